@@ -1,0 +1,14 @@
+Namespace Models
+
+    ''' <summary>
+    ''' The values are distinct powers of two, so states can be combined and tested with And.
+    ''' </summary>
+    <Flags()>
+    Public Enum ObjectState
+        Unchanged = 1
+        Added = 2
+        Modified = 4
+        Deleted = 8
+    End Enum
+
+End Namespace

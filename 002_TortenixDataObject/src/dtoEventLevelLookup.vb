@@ -1,0 +1,23 @@
+Imports System.ComponentModel
+Imports System.Runtime.Serialization
+
+<DataContract, Serializable>
+Public Class dtoEventLevelLookup : Inherits Manager.DataObject.DataObjectLookupRowBase
+
+#Region " Properties "
+
+    <DataMember>
+    Public Overrides Property ID As Guid?
+
+    ''' <summary>
+    ''' DisplayName supplies the caption for bound grids and editors.
+    ''' </summary>
+    <DataMember, DisplayName("Event Level")>
+    Public Property EventLevel As String
+
+    <DataMember>
+    Public Property Archive As Boolean
+
+#End Region
+
+End Class

@@ -1,0 +1,43 @@
+Imports Tortenix.CoreV4
+Imports Tortenix.DataObject
+Imports Tortenix.DataObject.Models
+
+''' <summary>
+''' Client for the contact document service, resolved from the "ContactDocument" endpoint name.
+''' </summary>
+Public Class ContactDocument
+    Inherits Tortenix.CoreV4.DashboardWCFClientBase(Of Tortenix.IDataAccess.IContactDocument)
+    Public Sub New(ByVal ConnectionKey As Tortenix.DataObject.ConnectionContext)
+        MyBase.New(ConnectionKey)
+    End Sub
+
+    Protected Overrides Function GetEndPoint() As System.ServiceModel.EndpointAddress
+        Return New System.ServiceModel.EndpointAddress(DashboardCloudService.getEndpointAddress("ContactDocument", "Dashboard"))
+    End Function
+
+    Function GetContactDocument(ByVal tblContactDocument As Models.tblContactDocument) As Models.tblContactDocument
+
+        ' Tracking is stopped while the content loads, so filling ContactDocument is not recorded
+        ' as a change. It is then restarted so that only later edits count. The passed record is
+        ' changed in place and returned.
+        tblContactDocument.StopTracking()
+        tblContactDocument.ContactDocument = Client.GetContactDocument(Me.ConnectionKey, tblContactDocument.ContactDocumentID)
+        tblContactDocument.StartTrackingAll()
+        Return tblContactDocument
+
+    End Function
+
+
+    Function GetContactDocumentList(ByVal ContactID As Guid) As Generic.List(Of Models.tblContactDocument)
+        GetContactDocumentList = New Generic.List(Of Models.tblContactDocument)(Client.GetContactDocumentList(Me.ConnectionKey, ContactID))
+    End Function
+
+
+    Sub UpdateContactDocument(ByVal UpdateContext As UpdateContext, ByVal tblContactDocument As Models.tblContactDocument)
+        ' Nothing is sent when the record has no tracked changes.
+        If tblContactDocument.HasChanges = True Then
+            Client.UpdateContactDocument(Me.ConnectionKey, UpdateContext, tblContactDocument)
+        End If
+    End Sub
+
+End Class

@@ -1,0 +1,62 @@
+Partial Class frmExtractPupil
+    Inherits Tortenix.CoreV4.frmBase
+    Implements CoreV4.IExtract
+
+    Friend WithEvents tbManager As Infragistics.Win.UltraWinToolbars.UltraToolbarsManager
+    Friend WithEvents frmReportWizard_Fill_Panel As System.Windows.Forms.Panel
+    Friend WithEvents _frmReportWizard_Toolbars_Dock_Area_Left As Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea
+    Friend WithEvents _frmReportWizard_Toolbars_Dock_Area_Right As Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea
+    Friend WithEvents _frmReportWizard_Toolbars_Dock_Area_Top As Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea
+    Friend WithEvents _frmReportWizard_Toolbars_Dock_Area_Bottom As Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea
+    Friend WithEvents tcWizard As Infragistics.Win.UltraWinTabControl.UltraTabControl
+    Friend WithEvents UltraTabSharedControlsPage1 As Infragistics.Win.UltraWinTabControl.UltraTabSharedControlsPage
+    Friend WithEvents UltraTabPageControl1 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents lblStart As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraLabel1 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraLabel2 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents txtReportTitle As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents UltraLabel3 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraTabPageControl4 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents UltraTabPageControl5 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents UltraLabel5 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents PictureBox4 As System.Windows.Forms.PictureBox
+    Friend WithEvents UltraLabel6 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraTabPageControl7 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents UltraLabel12 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraLabel13 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraLabel11 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraTabPageControl2 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents UltraLabel22 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraTabPageControl3 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents UltraTabPageControl6 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents UltraTabPageControl9 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents UltraTabPageControl10 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents UltraTabPageControl11 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents UltraTabPageControl12 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents rdoSendSMS As System.Windows.Forms.RadioButton
+    Friend WithEvents rdoEmail As System.Windows.Forms.RadioButton
+    Friend WithEvents rdoWrite As System.Windows.Forms.RadioButton
+    Friend WithEvents rdoExtractSQL As System.Windows.Forms.RadioButton
+    Friend WithEvents rdoRecordperActivity As System.Windows.Forms.RadioButton
+    Friend WithEvents rdoRecordperPupil As System.Windows.Forms.RadioButton
+    Friend WithEvents txtSchoolYear As System.Windows.Forms.NumericUpDown
+    Friend WithEvents rdoSchoolYearEqual As System.Windows.Forms.RadioButton
+    Friend WithEvents rdoSchoolYearYounger As System.Windows.Forms.RadioButton
+    Friend WithEvents rdoSchoolYearOlder As System.Windows.Forms.RadioButton
+    Friend WithEvents rdoSchoolYearAdults As System.Windows.Forms.RadioButton
+    Friend WithEvents rdoSchoolYearAny As System.Windows.Forms.RadioButton
+    Friend WithEvents UltraLabel9 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents rdoKS1 As System.Windows.Forms.RadioButton
+    Friend WithEvents rdoKS2 As System.Windows.Forms.RadioButton
+    Friend WithEvents rdoKS3 As System.Windows.Forms.RadioButton
+    Friend WithEvents rdoKS4 As System.Windows.Forms.RadioButton
+    Friend WithEvents rdoKSAny As System.Windows.Forms.RadioButton
+    Friend WithEvents UltraLabel10 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents rdoLessonSubject As System.Windows.Forms.RadioButton
+    Friend WithEvents rdoLessonNotAttend As System.Windows.Forms.RadioButton
+    Friend WithEvents rdoLessonAny As System.Windows.Forms.RadioButton
+    Friend WithEvents rdoLessonActivity As System.Windows.Forms.RadioButton
+    Friend WithEvents rdoLessonNotRelevant As System.Windows.Forms.RadioButton
+    Friend WithEvents UltraLabel14 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents rdoGroupNotAttend As System.Windows.Forms.RadioButton
+End Class

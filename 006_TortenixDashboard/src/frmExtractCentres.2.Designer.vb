@@ -1,0 +1,63 @@
+Partial Class frmExtractCentres
+    Inherits Tortenix.CoreV4.frmBase
+    Implements Tortenix.CoreV4.IExtract
+
+    Friend WithEvents tbManager As Infragistics.Win.UltraWinToolbars.UltraToolbarsManager
+    Friend WithEvents frmReportWizard_Fill_Panel As System.Windows.Forms.Panel
+    Friend WithEvents _frmReportWizard_Toolbars_Dock_Area_Left As Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea
+    Friend WithEvents _frmReportWizard_Toolbars_Dock_Area_Right As Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea
+    Friend WithEvents _frmReportWizard_Toolbars_Dock_Area_Top As Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea
+    Friend WithEvents _frmReportWizard_Toolbars_Dock_Area_Bottom As Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea
+    Friend WithEvents tcWizard As Infragistics.Win.UltraWinTabControl.UltraTabControl
+    Friend WithEvents UltraTabSharedControlsPage1 As Infragistics.Win.UltraWinTabControl.UltraTabSharedControlsPage
+    Friend WithEvents UltraTabPageControl1 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents lblStart As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraLabel1 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraLabel2 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents txtReportTitle As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents UltraLabel3 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraTabPageControl4 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents UltraTabPageControl5 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents UltraLabel5 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents PictureBox4 As PictureBox
+    Friend WithEvents UltraLabel6 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraTabPageControl7 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents UltraLabel12 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraLabel13 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraLabel11 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraTabPageControl2 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents UltraTabPageControl3 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents rdoEmail As RadioButton
+    Friend WithEvents rdoWrite As RadioButton
+    Friend WithEvents rdoProduceLabels As RadioButton
+    Friend WithEvents rdoExtractSQL As RadioButton
+    Friend WithEvents UltraTabPageControl6 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents UltraTabPageControl8 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents UltraTabPageControl9 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents rdoCentreSpecific As RadioButton
+    Friend WithEvents rdoCentresAll As RadioButton
+    Friend WithEvents pnlCentreCriteria As Panel
+    Friend WithEvents chkChargeCategory As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents chkSector As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents chkArea As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents pnlLessons As Panel
+    Friend WithEvents UltraLabel4 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents rdoIncludeActivityPlan As RadioButton
+    Friend WithEvents rdoIncludeLessons As RadioButton
+    Friend WithEvents rdoDontIncludeLessons As RadioButton
+    Friend WithEvents rdoLessons As RadioButton
+    Friend WithEvents rdoLessonsNone As RadioButton
+    Friend WithEvents rdoLessonNotRelevant As RadioButton
+    Friend WithEvents UltraLabel8 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraLabel7 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents rdoActivitiesSpecific As RadioButton
+    Friend WithEvents rdoActivitiesAny As RadioButton
+    Friend WithEvents pnlActivities As Panel
+    Friend WithEvents btnActivityRemoveAll As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents btnActivityRemove As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents btnActivityAddAll As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents btnActivityAdd As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents rdoNoDebt As RadioButton
+    Friend WithEvents rdoOutstandingDebt As RadioButton
+    Friend WithEvents rdoDebtNotRelevant As RadioButton
+End Class

@@ -1,0 +1,63 @@
+Partial Class frmExtractPupil
+    Inherits Tortenix.CoreV4.frmBase
+    Implements Tortenix.CoreV4.IExtract
+
+    Friend WithEvents PDRCentreLessons As Tortenix.Dashboard.TortenixDateRange
+    Friend WithEvents PDRGroupMembership As Tortenix.Dashboard.TortenixDateRange
+    Friend WithEvents PDRTeacher As Tortenix.Dashboard.TortenixDateRange
+    Friend WithEvents PDRHire As Tortenix.Dashboard.TortenixDateRange
+    Friend WithEvents PDRPerPupilActivity As Tortenix.Dashboard.TortenixDateRange
+    Friend WithEvents gbxYear As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents cbxAcademicYears As Infragistics.Win.UltraWinGrid.UltraCombo
+    Friend WithEvents UltraLabel19 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents gbxStarterLeaver As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents optStarterLeaver As Infragistics.Win.UltraWinEditors.UltraOptionSet
+    Friend WithEvents StatusBar As Infragistics.Win.UltraWinStatusBar.UltraStatusBar
+    Friend WithEvents rdoExcel As System.Windows.Forms.RadioButton
+    Friend WithEvents cbxReceivesTuitionAtSchool As Infragistics.Win.UltraWinGrid.UltraCombo
+    Friend WithEvents rdoReceivesTuitionAtSchool As System.Windows.Forms.RadioButton
+    Friend WithEvents gbxIncludeInResults As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
+    Friend WithEvents dgInclude As Infragistics.Win.UltraWinGrid.UltraGrid
+    Friend WithEvents rdoIncludeSpecified As System.Windows.Forms.RadioButton
+    Friend WithEvents rdoIncludeAll As System.Windows.Forms.RadioButton
+    Friend WithEvents rdoMailMerge As System.Windows.Forms.RadioButton
+    Friend WithEvents dgSQL As Infragistics.Win.UltraWinGrid.UltraGrid
+    Friend WithEvents bsRecordSelect As System.Windows.Forms.BindingSource
+    Friend WithEvents UltraTabPageControl8 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents cbxCourse As Infragistics.Win.UltraWinGrid.UltraCombo
+    Friend WithEvents cbxActivityPlan As Infragistics.Win.UltraWinGrid.UltraCombo
+    Friend WithEvents cbxModule As Infragistics.Win.UltraWinGrid.UltraCombo
+    Friend WithEvents chkCourse As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents chkActivityPlan As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents chkModule As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents PictureBox3 As PictureBox
+    Friend WithEvents UltraLabel4 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents PDRCourse As TortenixDateRange
+    Friend WithEvents rdoAttendsACourse As System.Windows.Forms.RadioButton
+    Friend WithEvents rdoCourseNotRelevant As System.Windows.Forms.RadioButton
+    Friend WithEvents rdoKS5 As System.Windows.Forms.RadioButton
+    Friend WithEvents UltraTabPageControl14 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents pdrEvents As TortenixDateRange
+    Friend WithEvents PictureBox11 As PictureBox
+    Friend WithEvents pnlEvent As Panel
+    Friend WithEvents lvSelectedEvents As Infragistics.Win.UltraWinListView.UltraListView
+    Friend WithEvents lvAvailableEvents As Infragistics.Win.UltraWinListView.UltraListView
+    Friend WithEvents btnEventRemoveAll As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents btnEventRemove As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents btnEventAddAll As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents btnEventAdd As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents rdoEventNotAttend As RadioButton
+    Friend WithEvents rdoEventAny As RadioButton
+    Friend WithEvents rdoEventSpecific As RadioButton
+    Friend WithEvents rdoEventNotRelevant As RadioButton
+    Friend WithEvents UltraLabel20 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraTabPageControl15 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents pdrSubscriptionMembership As TortenixDateRange
+    Friend WithEvents PictureBox12 As PictureBox
+    Friend WithEvents pnlSubscription As Panel
+    Friend WithEvents lvSelectedSubscriptions As Infragistics.Win.UltraWinListView.UltraListView
+    Friend WithEvents lvAvailableSubscriptions As Infragistics.Win.UltraWinListView.UltraListView
+    Friend WithEvents btnSubscriptionRemoveAll As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents btnSubscriptionRemove As Infragistics.Win.Misc.UltraButton
+End Class

@@ -1,0 +1,4 @@
+Partial Class frmParameterEducation
+    Inherits frmSingleBase
+
+End Class

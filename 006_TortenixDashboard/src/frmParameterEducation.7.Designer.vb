@@ -1,0 +1,4 @@
+Partial Class frmParameterEducation
+    Inherits Tortenix.Dashboard.frmSingleBase
+
+End Class

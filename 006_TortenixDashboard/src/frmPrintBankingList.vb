@@ -1,0 +1,48 @@
+Public Class frmPrintBankingList
+
+#Region "Init"
+
+    Protected Overrides Sub SetFunctionKey()
+        Me.m_FunctionKey = "BankingList"
+    End Sub
+
+    Public Sub New()
+
+        ' This call is required by the designer.
+        InitializeComponent()
+
+    End Sub
+
+#End Region
+
+#Region "Reports"
+
+    Protected Overrides Sub DefineReports()
+
+        Reports.Clear()
+
+        ' Returning after the clear leaves Reports empty, so nothing prints. Text of only spaces
+        ' passes this check.
+        If Me.txtPaySlipNo.Text = "" Then
+            Tortenix.CoreV4.CoreFunctions.ShowErrorMessage("Please Enter a Payslip Number", "Print Bank List")
+            Return
+        End If
+
+        Dim rptPack As New Report(System.Reflection.Assembly.GetExecutingAssembly, "BankingList")
+
+        ' The text goes in exactly as typed, untrimmed.
+        rptPack.ReportSQLCommand.Parameters.AddWithValue("@PaySlipNo", Me.txtPaySlipNo.Text)
+
+        rptPack.ReportSQLCommand.CommandText = "rptx_BankingList"
+        rptPack.ReportSQLCommand.CommandType = CommandType.StoredProcedure
+
+        rptPack.RunTimeLocalFields.Add("__ReportTitle", "Banking List")
+        rptPack.RunTimeLocalFields.Add("__ReportBusinessName", Tortenix.CoreV4.Common.curConfiguration.BusinessName)
+
+        Reports.Add(rptPack)
+
+    End Sub
+
+#End Region
+
+End Class

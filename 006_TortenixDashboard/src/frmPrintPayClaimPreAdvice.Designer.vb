@@ -1,0 +1,127 @@
+#Region "imports"
+
+Imports Infragistics.Win.Misc
+Imports Infragistics.Win.UltraWinGrid
+Imports Infragistics.Win.UltraWinEditors
+Imports System
+Imports System.Collections.Generic
+Imports System.ComponentModel
+Imports System.Drawing
+Imports Tortenix.CoreV4
+Imports System.Windows.Forms
+#End Region
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmPrintPayClaimPreAdvice
+    Inherits frmPrintBase
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    Friend WithEvents cbxTeacher As Infragistics.Win.UltraWinGrid.UltraCombo
+    Friend WithEvents chkTeacher As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents lblFromDate As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents cbxPayClaimDate As Infragistics.Win.UltraWinGrid.UltraCombo
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim UltraToolTipInfo1 As Infragistics.Win.UltraWinToolTip.UltraToolTipInfo = New Infragistics.Win.UltraWinToolTip.UltraToolTipInfo("Select relevant Teacher from menu", Infragistics.Win.ToolTipImage.Default, Nothing, Infragistics.Win.DefaultableBoolean.Default)
+        Dim UltraToolTipInfo2 As Infragistics.Win.UltraWinToolTip.UltraToolTipInfo = New Infragistics.Win.UltraWinToolTip.UltraToolTipInfo("Tick for a specific Teacher", Infragistics.Win.ToolTipImage.Default, Nothing, Infragistics.Win.DefaultableBoolean.Default)
+        Dim UltraToolTipInfo3 As Infragistics.Win.UltraWinToolTip.UltraToolTipInfo = New Infragistics.Win.UltraWinToolTip.UltraToolTipInfo("Select Claim Date from menu", Infragistics.Win.ToolTipImage.Default, Nothing, Infragistics.Win.DefaultableBoolean.Default)
+        Me.cbxTeacher = New Infragistics.Win.UltraWinGrid.UltraCombo()
+        Me.chkTeacher = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
+        Me.lblFromDate = New Infragistics.Win.Misc.UltraLabel()
+        Me.cbxPayClaimDate = New Infragistics.Win.UltraWinGrid.UltraCombo()
+        Me.frmBase_Fill_Panel.SuspendLayout()
+        CType(Me.InboxControlStyler1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.cbxTeacher, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.chkTeacher, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.cbxPayClaimDate, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'frmBase_Fill_Panel
+        '
+        Me.frmBase_Fill_Panel.Controls.Add(Me.cbxTeacher)
+        Me.frmBase_Fill_Panel.Controls.Add(Me.cbxPayClaimDate)
+        Me.frmBase_Fill_Panel.Controls.Add(Me.lblFromDate)
+        Me.frmBase_Fill_Panel.Controls.Add(Me.chkTeacher)
+        Me.frmBase_Fill_Panel.Location = New System.Drawing.Point(0, 164)
+        Me.frmBase_Fill_Panel.Size = New System.Drawing.Size(463, 126)
+        Me.InboxControlStyler1.SetStyleSettings(Me.frmBase_Fill_Panel, New Infragistics.Win.AppStyling.Runtime.InboxControlStyleSettings(Infragistics.Win.DefaultableBoolean.[Default]))
+        '
+        'cbxTeacher
+        '
+        Me.cbxTeacher.Cursor = System.Windows.Forms.Cursors.Arrow
+        Me.cbxTeacher.LimitToList = True
+        Me.cbxTeacher.Location = New System.Drawing.Point(139, 33)
+        Me.cbxTeacher.MaxDropDownItems = 10
+        Me.cbxTeacher.Name = "cbxTeacher"
+        Me.cbxTeacher.Size = New System.Drawing.Size(200, 22)
+        Me.cbxTeacher.TabIndex = 29
+        UltraToolTipInfo1.ToolTipText = "Select relevant Teacher from menu"
+        Me.UltraToolTipManager1.SetUltraToolTip(Me.cbxTeacher, UltraToolTipInfo1)
+        Me.cbxTeacher.Visible = False
+        '
+        'chkTeacher
+        '
+        Me.chkTeacher.BackColor = System.Drawing.Color.Transparent
+        Me.chkTeacher.BackColorInternal = System.Drawing.Color.Transparent
+        Me.chkTeacher.Location = New System.Drawing.Point(69, 30)
+        Me.chkTeacher.Name = "chkTeacher"
+        Me.chkTeacher.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.chkTeacher.Size = New System.Drawing.Size(64, 25)
+        Me.chkTeacher.TabIndex = 28
+        Me.chkTeacher.Text = "Teacher"
+        UltraToolTipInfo2.ToolTipText = "Tick for a specific Teacher"
+        Me.UltraToolTipManager1.SetUltraToolTip(Me.chkTeacher, UltraToolTipInfo2)
+        '
+        'lblFromDate
+        '
+        Me.lblFromDate.BackColorInternal = System.Drawing.Color.Transparent
+        Me.lblFromDate.Location = New System.Drawing.Point(69, 70)
+        Me.lblFromDate.Name = "lblFromDate"
+        Me.lblFromDate.Size = New System.Drawing.Size(64, 23)
+        Me.lblFromDate.TabIndex = 39
+        Me.lblFromDate.Text = "Claim Date:"
+        '
+        'cbxPayClaimDate
+        '
+        Me.cbxPayClaimDate.Cursor = System.Windows.Forms.Cursors.Arrow
+        Me.cbxPayClaimDate.LimitToList = True
+        Me.cbxPayClaimDate.Location = New System.Drawing.Point(139, 70)
+        Me.cbxPayClaimDate.MaxDropDownItems = 10
+        Me.cbxPayClaimDate.Name = "cbxPayClaimDate"
+        Me.cbxPayClaimDate.Size = New System.Drawing.Size(129, 22)
+        Me.cbxPayClaimDate.TabIndex = 44
+        UltraToolTipInfo3.ToolTipText = "Select Claim Date from menu"
+        Me.UltraToolTipManager1.SetUltraToolTip(Me.cbxPayClaimDate, UltraToolTipInfo3)
+        '
+        'frmPrintPayClaimPreAdvice
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.ClientSize = New System.Drawing.Size(463, 315)
+        Me.Name = "frmPrintPayClaimPreAdvice"
+        Me.InboxControlStyler1.SetStyleSettings(Me, New Infragistics.Win.AppStyling.Runtime.InboxControlStyleSettings(Infragistics.Win.DefaultableBoolean.[Default]))
+        Me.Text = "Print Pay Claim Pre Advice"
+        Me.frmBase_Fill_Panel.ResumeLayout(False)
+        Me.frmBase_Fill_Panel.PerformLayout()
+        CType(Me.InboxControlStyler1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.cbxTeacher, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.chkTeacher, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.cbxPayClaimDate, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+
+    End Sub
+
+End Class

@@ -1,0 +1,5 @@
+Partial Class frmPupilApplication
+    Inherits frmInputBase
+
+    Protected Friend WithEvents frmActivityPlan As frmActivityPlan
+End Class

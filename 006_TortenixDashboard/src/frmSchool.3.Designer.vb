@@ -1,0 +1,67 @@
+Partial Class frmSchool
+    Inherits Tortenix.Dashboard.frmRecordCardBase
+
+    Friend WithEvents UltraTabSharedControlsPage2 As Infragistics.Win.UltraWinTabControl.UltraTabSharedControlsPage
+    Friend WithEvents UltraTabPageControl3 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents TortenixRichTextEditor1 As Tortenix.CoreV4.TortenixRichTextEditor
+    Friend WithEvents pnlAllocatedHours As System.Windows.Forms.Panel
+    Friend WithEvents cbxProvisionType As Infragistics.Win.UltraWinGrid.UltraCombo
+    Friend WithEvents lblProvisionType As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents tabHireDetails As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents UltraLabel3 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraLabel2 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents TortenixDebtorBillingAdjustment1 As TortenixDebtorBillingAdjustment
+    Friend WithEvents txtAllocatedHours As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents txtWebSiteURL As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents lblWebsiteURL As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents gbxContactDetails As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents txtPrimaryContact As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents txtSecondaryContact As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents lblSecondaryContact As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblPrimaryContact As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents tabContacts As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents TortenixContactList1 As TortenixContactList
+    Friend WithEvents UltraTabPageControl2 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents TortenixUserPublishProfile1 As TortenixContactPublishProfile
+    Friend WithEvents lblAccountNo As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents txtAccountNo As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents cbxProspectus As Infragistics.Win.UltraWinGrid.UltraCombo
+    Friend WithEvents chkProspectus As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents txtPupilCount As Infragistics.Win.UltraWinEditors.UltraNumericEditor
+    Friend WithEvents lblThirdContact As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents txtThirdContact As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents lblSLAAgreed As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents dtpSLAAgreed As TortenixDatePicker
+    Friend WithEvents UltraTabPageControl1 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents TortenixGovComposition1 As TortenixGovComposition
+    Friend WithEvents UltraTabPageControl4 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents TortenixGovAppointment1 As TortenixGovAppointment
+    Friend WithEvents UltraTabPageControl5 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents TortenixGovMeeting1 As TortenixGovMeeting
+    Friend WithEvents pnlGovStatus As System.Windows.Forms.Panel
+    Friend WithEvents lblComposition As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblCurrentAppointments As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents txtCurrentAppointment As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents txtComposition As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents txtCurrentVacancies As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblCurrentVacancies As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents TortenixResourceHireLoan1 As TortenixResourceHireLoan
+    Friend WithEvents TortenixSchedule1 As TortenixSchedule
+    Friend WithEvents UltraTabPageControl6 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents TortenixOfstedInspection1 As TortenixOfstedInspection
+    Friend WithEvents UltraTabPageControl7 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents TortenixGovPosition1 As TortenixGovPosition
+    Friend WithEvents UltraTabPageControl8 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents chkUseDifferentInvoiceDetails As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents gbxInvoice As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents txtInvoiceFaxNo As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents txtInvoiceTelNo As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents txtInvoiceEmail As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents lblInvoiceAddress As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents TortenixAddressInvoice As TortenixAddress
+    Friend WithEvents lblInvoiceEmail As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblInvoiceTelephoneNo As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblInvoiceFaxNo As Infragistics.Win.Misc.UltraLabel
+    Private WithEvents TortenixLedger As TortenixLedger
+
+End Class

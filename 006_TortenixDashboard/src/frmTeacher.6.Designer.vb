@@ -1,0 +1,53 @@
+Partial Class frmTeacher
+    Inherits frmRecordCardBase
+
+    Friend WithEvents UltraTabSharedControlsPage1 As Infragistics.Win.UltraWinTabControl.UltraTabSharedControlsPage
+    Friend WithEvents UltraTabPageControl1 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents UltraTabPageControl3 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents gbxEmploymentStatus As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents btnNewFTE As System.Windows.Forms.Button
+    Friend WithEvents dgFTE As Infragistics.Win.UltraWinGrid.UltraGrid
+    Friend WithEvents dgPayScales As Infragistics.Win.UltraWinGrid.UltraGrid
+    Friend WithEvents PayScales As Infragistics.Win.UltraWinToolbars.UltraToolbarsManager
+    Friend WithEvents UltraTabPageControl4 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents optEmploymentStatus As Infragistics.Win.UltraWinEditors.UltraOptionSet
+    Friend WithEvents pnlContractFTE As System.Windows.Forms.Panel
+    Friend WithEvents dtpDateFinished As TortenixDatePicker
+    Friend WithEvents dtpDateStarted As TortenixDatePicker
+    Friend WithEvents dtpDOB As TortenixDatePicker
+    Friend WithEvents dtpPoliceCheckSubmitted As TortenixDatePicker
+    Friend WithEvents dtpPoliceCheck As TortenixDatePicker
+    Friend WithEvents tabActivities As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents dgActivities As Infragistics.Win.UltraWinGrid.UltraGrid
+    Friend WithEvents UltraTabPageControl6_Fill_Panel As System.Windows.Forms.Panel
+    Friend WithEvents Activity As Infragistics.Win.UltraWinToolbars.UltraToolbarsManager
+    Friend WithEvents TortenixRichTextEditor1 As Tortenix.CoreV4.TortenixRichTextEditor
+    Friend WithEvents dtpFTEDate As Infragistics.Win.UltraWinEditors.UltraDateTimeEditor
+    Friend WithEvents btnPhoto As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents UltraLabel1 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents pbxPhoto As Infragistics.Win.UltraWinEditors.UltraPictureBox
+    Friend WithEvents btnDeletePhoto As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents cbxToAssessment As Infragistics.Win.UltraWinGrid.UltraCombo
+    Friend WithEvents cbxFromAssessment As Infragistics.Win.UltraWinGrid.UltraCombo
+    Friend WithEvents cbxActivity As Infragistics.Win.UltraWinGrid.UltraCombo
+    Friend WithEvents UltraLabel2 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents txtPoliceCheckRef As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents tabPayScales As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents dtpPayScaleEffectiveDate As Infragistics.Win.UltraWinEditors.UltraDateTimeEditor
+    Friend WithEvents txtWebSiteUrl As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents lblWebSite As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraLabel3 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraTabPageControl5 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents UltraTabPageControl6 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents TortenixUserAccess As TortenixUserAccess
+    Friend WithEvents chkLineManager As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents cbxLineManager As Infragistics.Win.UltraWinGrid.UltraCombo
+    Friend WithEvents lblBankAccountSortCode As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblBankAccountNo As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents lblBankAccountName As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents txtBankAccountName As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents txtBankAccountNo As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents bsTeacherActivities As System.Windows.Forms.BindingSource
+    Friend WithEvents bsTeacherPayScale As System.Windows.Forms.BindingSource
+    Friend WithEvents cbxPayScale As Infragistics.Win.UltraWinGrid.UltraCombo
+End Class

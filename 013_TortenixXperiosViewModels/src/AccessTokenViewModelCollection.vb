@@ -1,0 +1,4 @@
+Partial Public Class AccessTokenViewModelCollection
+
+
+End Class

@@ -1,0 +1,116 @@
+Imports Tortenix.Xperios.Client.Environment
+Imports Tortenix.Xperios.Core
+Imports Tortenix.Xperios.DataProxy
+Imports Tortenix.Xperios.Models
+
+Partial Public Class ActivityPlanViewModelCollection
+    Inherits ListBaseViewModelCollection(Of ActivityPlanViewModel)
+    Implements IHelpPopup, IActivityClientViewModel, IExcelViewModel
+
+#Region "Constructor"
+
+
+#End Region
+
+#Region "Data Lookup"
+
+    Public Async Function GetLookupBySchoolIDAsync(ByVal SchoolID As Guid, Optional ByVal ClearList As Boolean = True) As Task(Of ServerReplyContext)
+        If ClearList Then VmList.Clear()
+        Using ActivityPlanProxy As New ActivityPlanProxy(UseMaster, False)
+
+            Dim ModelReply = Await ActivityPlanProxy.ActivityPlanLookupBySchoolIDAsync(SchoolID)
+            ' On failure the list has already been cleared when ClearList is True, and returning
+            ' here still disposes the proxy.
+            If Not ModelReply.Success Then Return ModelReply.ToServerReplyContext
+
+
+            For Each ActivityPlanModel In ModelReply.ModelList
+                'Skip existing in list
+                Dim LoopActivityPlanModel = ActivityPlanModel
+                ' A plan already in the list is skipped only when appending; after a clear the
+                ' list starts empty.
+                If Not ClearList AndAlso VmList.Any(Function(x) x.ActivityPlanID = LoopActivityPlanModel.ActivityPlanID) Then Continue For
+
+                'Get LKVM
+                Await New ActivityPlanViewModel(Me, True, Nothing, New LKActivityPlanViewModel With {.LKActivityPlanModel = LoopActivityPlanModel}, False).InitialiseDataloadAsync()
+            Next
+
+        End Using
+        Return New ServerReplyContext
+    End Function
+
+    Public Async Function GetActivityPlanAsync(ActivityPlan As Guid) As Task(Of ServerObjectReplyContext(Of ActivityPlanViewModel))
+        Dim ActivityPlanVM As ActivityPlanViewModel
+        Dim ReturnContext As New ServerObjectReplyContext(Of ActivityPlanViewModel)
+        ' A plan already in the list is returned without a server call.
+        ActivityPlanVM = Me.VmList.Where(Function(x) x.ActivityPlanID = ActivityPlan).FirstOrDefault
+        If ActivityPlanVM Is Nothing Then
+            ActivityPlanVM = New ActivityPlanViewModel(Me, False, Nothing, Nothing, False)
+            Using ActivityPlanProxy As New ActivityPlanProxy(UseMaster, False)
+                Dim DBModel = Await ActivityPlanProxy.GetActivityPlanModelAsync(ActivityPlan, 1)
+                If Not DBModel.Success Then
+                    ReturnContext.SetError(DBModel.ErrorContext, "")
+                    Return ReturnContext
+                End If
+                ' A successful reply with no model means the plan does not exist and is reported
+                ' as a failure.
+                If DBModel.Model Is Nothing Then
+                    ReturnContext.ResultInformation = ""
+                    ReturnContext.Success = False
+                    ReturnContext.ErrorContext = New ErrorContext($"ActivityPlan with ID {ActivityPlan} not found", "", "")
+                    Return ReturnContext
+                End If
+
+
+                ActivityPlanVM.ItemModel = DBModel.Model
+                Me.VmList.Add(ActivityPlanVM)
+                ReturnContext.ReplyObject = ActivityPlanVM
+                ' Adding a plan loaded from the server leaves the collection unmodified.
+                Me.Modified = False
+            End Using
+        Else
+            ReturnContext.ReplyObject = ActivityPlanVM
+
+        End If
+
+        Return ReturnContext
+    End Function
+
+#End Region
+
+#Region "SLA"
+
+    ''' <summary>
+    ''' Instantiates a new ViewModel Collection that explicity loads the ActivityPlan SLAs for the owner of ActivityPlan contact owner; the model instances are added directly to list of the SLAViewModelCollection
+    ''' </summary>
+    ''' <param name="SchoolID"></param>
+    ''' <returns></returns>
+    Public Async Function LoadSLAsAsync(SchoolID As Guid) As Task(Of ServerReplyContext)
+        ' The SLA collection is built once and reused for every school, so its toolbar items are
+        ' added to the root only once.
+        If SLAViewModelCollection Is Nothing Then
+            SLAViewModelCollection = New SLAViewModelCollection(RootViewModel, ParentViewModel, False)
+            Await SLAViewModelCollection.InitialiseDataloadAsync()
+            Await SLAViewModelCollection.LoadLookupsAsync()
+            Call RootViewModel.ToolBarItems.AddRange(SLAViewModelCollection.DefineMenuToolBar)
+
+        End If
+        If Not SLALoaded.Contains(SchoolID) Then
+            ' The school is marked before the request, so a later call for the same school never
+            ' fetches its SLAs again, whatever this request returns.
+            SLALoaded.Add(SchoolID)
+            Dim SLAReply = Await SLAViewModelCollection.GetLookupByContactIDAsync(SchoolID, False)
+            If Not SLAReply.Success Then
+                Call DisplayErrorMessage("LoadAsync SLAs", SLAReply.ErrorContext, True, Nothing)
+                Return SLAReply
+            End If
+        End If
+
+
+        Return New ServerReplyContext
+    End Function
+
+
+#End Region
+
+End Class

@@ -1,0 +1,954 @@
+Imports Tortenix.Core
+Imports Tortenix.Core.ViewModels
+
+Partial Public Class AuditionApplicantViewModel
+    Inherits PupilActivityViewModel
+
+#Region "Properties"
+
+    Public ReadOnly Property AuditionTimeSlot_Duration_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("AuditionTimeSlot_Duration")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                    Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
+                    Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Automatic
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.ReadOnly Then
+                        If AuditionTimeSlot_Duration = 0 Then
+                            Return False
+                        Else
+                            Return True
+                        End If
+                    Else
+                        Return True
+                    End If
+                Case Else
+                    Return False
+            End Select
+        End Get
+    End Property
+
+
+    '-----------------------------------------------
+    ' Linked ViewModel Dsc for Bursary1_BursaryDsc
+    '-----------------------------------------------
+    Public Property Bursary1_BursaryLK() As LKBursaryViewModel
+        Get
+            ' Resolves the lookup entry for the Bursary1 ID. When no ID is selected it returns
+            ' Nothing, whatever is cached.
+            If Bursary1 IsNot Nothing Then
+                '--- get Bursary1 from BursaryLK
+                'if ther is no lk list then return nothing
+                If ParentCollection IsNot Nothing Then
+                    If ParentCollection.ParentUpdateableViewModel IsNot Nothing Then
+                        ' This tests the exact runtime type, so a subclass of BursaryViewModel
+                        ' does not take this branch. On a match the parent's LKBursaryViewModel is
+                        ' returned as it is. It is not compared with Bursary1, not stored in
+                        ' m_Bursary1_BursaryLK, and is the same object Bursary2_BursaryLK returns.
+                        If ParentCollection.ParentUpdateableViewModel.GetType Is GetType(BursaryViewModel) Then
+                            Dim vm As VMBase = ParentCollection.ParentUpdateableViewModel
+                            Dim ct As BursaryViewModel = DirectCast(vm, BursaryViewModel)
+                            Return ct.LKBursaryViewModel
+                        End If
+                    End If
+                End If
+
+                ' The list searched is the parent collection's BursaryLK for a collection item,
+                ' otherwise this record's own BursaryLK. If that list is Nothing the result is
+                ' Nothing, even when an entry is cached.
+                If ParentCollection IsNot Nothing Then
+                    If ParentCollection.BursaryLK Is Nothing Then Return Nothing
+                Else
+                    If BursaryLK Is Nothing Then Return Nothing
+                End If
+
+                'it must be the same as the LK that's already in the LK list
+                If m_Bursary1_BursaryLK IsNot Nothing Then
+                    ' This reads as (ID = Bursary1) = False. The list is searched only when the
+                    ' cached entry's ID differs from the current Bursary1. A matching cache is
+                    ' returned without touching the list.
+                    If m_Bursary1_BursaryLK.ID = Bursary1 = False Then
+                        'we have to load it from the LK view model list
+                        If ParentCollection IsNot Nothing Then
+                            ' Linear search where the first entry with a matching ID wins.
+                            ' Duplicate IDs in the list resolve to the earliest one.
+                            For Each e As LKBursaryViewModel In ParentCollection.BursaryLK
+                                If e.ID = Bursary1 Then
+                                    'found the correct bursary
+                                    m_Bursary1_BursaryLK = e
+                                    Exit For
+                                End If
+                            Next
+                        Else
+                            For Each e As LKBursaryViewModel In BursaryLK
+                                If e.ID = Bursary1 Then
+                                    'found the correct bursary
+                                    m_Bursary1_BursaryLK = e
+                                    Exit For
+                                End If
+                            Next
+                        End If
+                    End If
+                Else
+                    'we have to load it from the the LK view model list
+                    If ParentCollection IsNot Nothing Then
+                        ' Nothing is cached yet. If no entry matches, m_Bursary1_BursaryLK stays
+                        ' Nothing and so does the result.
+                        For Each e As LKBursaryViewModel In ParentCollection.BursaryLK
+                            If e.ID = Bursary1 Then
+                                'found the correct bursary
+                                m_Bursary1_BursaryLK = e
+                                Exit For
+                            End If
+                        Next
+                    Else
+                        For Each e As LKBursaryViewModel In BursaryLK
+                            If e.ID = Bursary1 Then
+                                'found the correct bursary
+                                m_Bursary1_BursaryLK = e
+                                Exit For
+                            End If
+                        Next
+                    End If
+                End If
+
+                Return m_Bursary1_BursaryLK
+            Else
+                'there is no bursary selected
+                Return Nothing
+            End If
+        End Get
+        Set(ByVal value As LKBursaryViewModel)
+            ' The cache is replaced before the ID is compared. Setting Nothing clears the cache
+            ' but leaves Bursary1 as it was, so the next read looks the entry up again from the
+            ' list.
+            m_Bursary1_BursaryLK = value
+            If m_Bursary1_BursaryLK IsNot Nothing Then
+                ' The ID is written and the record marked modified only on a change of ID, or on a
+                ' first selection when Bursary1 is Nothing. Reselecting the same bursary changes
+                ' neither. The Is Nothing test makes a first selection count even when comparing
+                ' with an empty Bursary1 does not give True.
+                If Bursary1 = m_Bursary1_BursaryLK.ID = False OrElse Bursary1 Is Nothing Then
+                    ' The ID is written before the modified flag is raised, so anything reacting
+                    ' to the flag already sees the new ID.
+                    Bursary1 = m_Bursary1_BursaryLK.ID
+
+                    'if we are attached as a collection item
+                    If Attached = True Then
+                        ' A collection item flags its parent collection instead of itself, so the
+                        ' change is seen at collection level.
+                        ParentCollection.Modified = True
+                    Else
+                        Modified = True
+                    End If
+                End If
+            End If
+        End Set
+    End Property
+    Private m_Bursary1_BursaryLK As LKBursaryViewModel
+
+    Public ReadOnly Property Bursary1_DisplayName As String
+        Get
+            ' In design mode a fixed placeholder is returned and the lookup is never read.
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
+                Return "(DisplayName)"
+            Else
+                ' Each read resolves Bursary1_BursaryLK again, which can mean a search of the
+                ' lookup list.
+                If Bursary1_BursaryLK Is Nothing Then
+                    Return Nothing
+                Else
+                    Return Bursary1_BursaryLK.DisplayName
+                End If
+            End If
+        End Get
+    End Property
+
+    <VSEditor("tblBursary", "BursaryDsc", MaxLength:=50)>
+    Public ReadOnly Property Bursary1_BursaryDsc As String
+        Get
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
+                Return "(BursaryDsc Value)"
+            Else
+                If Bursary1_BursaryLK Is Nothing Then
+                    Return Nothing
+                Else
+                    Return Bursary1_BursaryLK.BursaryDsc
+                End If
+            End If
+        End Get
+    End Property
+
+    Public ReadOnly Property Bursary1_BursaryDsc_Label As String
+        Get
+            Dim result As String = ""
+            ' A label from UserGetLabelDsc takes priority. Otherwise the language string for key
+            ' "BursaryDsc" is used, with "Bursary" as its default text.
+            If UserGetLabelDsc("Bursary1_BursaryDsc", result) = False Then
+                result = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("BursaryDsc", "Bursary")
+            End If
+            Return result
+        End Get
+    End Property
+
+    Public ReadOnly Property Bursary1_BursaryDsc_Visible As Boolean
+        Get
+            ' Hidden and Visible from UserCodeCheckVisibility win outright. Automatic always shows
+            ' the field outside read-only mode, and in read-only mode only when it holds a value.
+            ' Any other result hides it.
+            Select Case UserCodeCheckVisibility("Bursary1_BursaryDsc")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                    Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
+                    Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Automatic
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.ReadOnly Then
+                        ' In VB a Nothing string compares equal to "", so a missing bursary hides
+                        ' the description just as an empty one does.
+                        If Bursary1_BursaryDsc = "" Then
+                            Return False
+                        Else
+                            Return True
+                        End If
+                    Else
+                        Return True
+                    End If
+                Case Else
+                    Return False
+            End Select
+        End Get
+    End Property
+
+    <VSEditor("tblBursary", "Archive")>
+    Public ReadOnly Property Bursary1_Archive As Boolean
+        Get
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
+                ' The property is Boolean, so Nothing here reads as False. A bursary that is not
+                ' found cannot be told apart from one that is not archived.
+                Return Nothing
+            Else
+                If Bursary1_BursaryLK Is Nothing Then
+                    Return Nothing
+                Else
+                    Return Bursary1_BursaryLK.Archive
+                End If
+            End If
+        End Get
+    End Property
+
+    Public ReadOnly Property Bursary1_Archive_Label As String
+        Get
+            Dim result As String = ""
+            ' The label key is "Archive", with "Archive" as the default text when no user label
+            ' exists.
+            If UserGetLabelDsc("Bursary1_Archive", result) = False Then
+                result = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("Archive", "Archive")
+            End If
+            Return result
+        End Get
+    End Property
+
+    Public ReadOnly Property Bursary1_Archive_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("Bursary1_Archive")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                    Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
+                    Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Automatic
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.ReadOnly Then
+                        If Nullable.Equals(Bursary1_Archive, Nothing) Then
+                            Return False
+                        Else
+                            Return True
+                        End If
+                    Else
+                        Return True
+                    End If
+                Case Else
+                    Return False
+            End Select
+        End Get
+    End Property
+
+
+    '-----------------------------------------------
+    ' Linked ViewModel Dsc for Bursary2_BursaryDsc
+    '-----------------------------------------------
+    Public Property Bursary2_BursaryLK() As LKBursaryViewModel
+        Get
+            ' Same resolution as Bursary1_BursaryLK, keyed on Bursary2 and cached in
+            ' m_Bursary2_BursaryLK.
+            If Bursary2 IsNot Nothing Then
+                '--- get Bursary2 from BursaryLK
+                'if ther is no lk list then return nothing
+                If ParentCollection IsNot Nothing Then
+                    If ParentCollection.ParentUpdateableViewModel IsNot Nothing Then
+                        ' As for Bursary1, this branch ignores Bursary2's ID and returns the
+                        ' parent's single LKBursaryViewModel, uncached.
+                        If ParentCollection.ParentUpdateableViewModel.GetType Is GetType(BursaryViewModel) Then
+                            Dim vm As VMBase = ParentCollection.ParentUpdateableViewModel
+                            Dim ct As BursaryViewModel = DirectCast(vm, BursaryViewModel)
+                            Return ct.LKBursaryViewModel
+                        End If
+                    End If
+                End If
+
+                ' The list comes from the parent collection for a collection item, otherwise from
+                ' this record. A Nothing list gives Nothing.
+                If ParentCollection IsNot Nothing Then
+                    If ParentCollection.BursaryLK Is Nothing Then Return Nothing
+                Else
+                    If BursaryLK Is Nothing Then Return Nothing
+                End If
+
+                'it must be the same as the LK that's already in the LK list
+                If m_Bursary2_BursaryLK IsNot Nothing Then
+                    ' This reads as (ID = Bursary2) = False. The list is searched only when the
+                    ' cached entry belongs to another ID.
+                    If m_Bursary2_BursaryLK.ID = Bursary2 = False Then
+                        'we have to load it from the LK view model list
+                        If ParentCollection IsNot Nothing Then
+                            For Each e As LKBursaryViewModel In ParentCollection.BursaryLK
+                                If e.ID = Bursary2 Then
+                                    'found the correct bursary
+                                    m_Bursary2_BursaryLK = e
+                                    Exit For
+                                End If
+                            Next
+                        Else
+                            For Each e As LKBursaryViewModel In BursaryLK
+                                If e.ID = Bursary2 Then
+                                    'found the correct bursary
+                                    m_Bursary2_BursaryLK = e
+                                    Exit For
+                                End If
+                            Next
+                        End If
+                    End If
+                Else
+                    'we have to load it from the the LK view model list
+                    If ParentCollection IsNot Nothing Then
+                        ' No entry is cached yet. With no match in the list the result stays
+                        ' Nothing.
+                        For Each e As LKBursaryViewModel In ParentCollection.BursaryLK
+                            If e.ID = Bursary2 Then
+                                'found the correct bursary
+                                m_Bursary2_BursaryLK = e
+                                Exit For
+                            End If
+                        Next
+                    Else
+                        For Each e As LKBursaryViewModel In BursaryLK
+                            If e.ID = Bursary2 Then
+                                'found the correct bursary
+                                m_Bursary2_BursaryLK = e
+                                Exit For
+                            End If
+                        Next
+                    End If
+                End If
+
+                Return m_Bursary2_BursaryLK
+            Else
+                'there is no bursary selected
+                Return Nothing
+            End If
+        End Get
+        Set(ByVal value As LKBursaryViewModel)
+            ' Setting Nothing clears only the cache. Bursary2 keeps its ID and the next read looks
+            ' it up again.
+            m_Bursary2_BursaryLK = value
+            If m_Bursary2_BursaryLK IsNot Nothing Then
+                ' Only a changed ID or a first selection writes Bursary2 and raises the modified
+                ' flag. Reselecting the same bursary does neither.
+                If Bursary2 = m_Bursary2_BursaryLK.ID = False OrElse Bursary2 Is Nothing Then
+                    Bursary2 = m_Bursary2_BursaryLK.ID
+
+                    'if we are attached as a collection item
+                    If Attached = True Then
+                        ' A collection item marks its parent collection rather than itself.
+                        ParentCollection.Modified = True
+                    Else
+                        Modified = True
+                    End If
+                End If
+            End If
+        End Set
+    End Property
+    Private m_Bursary2_BursaryLK As LKBursaryViewModel
+
+    Public ReadOnly Property Bursary2_DisplayName As String
+        Get
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
+                Return "(DisplayName)"
+            Else
+                If Bursary2_BursaryLK Is Nothing Then
+                    Return Nothing
+                Else
+                    Return Bursary2_BursaryLK.DisplayName
+                End If
+            End If
+        End Get
+    End Property
+
+    <VSEditor("tblBursary", "BursaryDsc", MaxLength:=50)>
+    Public ReadOnly Property Bursary2_BursaryDsc As String
+        Get
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
+                Return "(BursaryDsc Value)"
+            Else
+                If Bursary2_BursaryLK Is Nothing Then
+                    Return Nothing
+                Else
+                    Return Bursary2_BursaryLK.BursaryDsc
+                End If
+            End If
+        End Get
+    End Property
+
+    Public ReadOnly Property Bursary2_BursaryDsc_Label As String
+        Get
+            Dim result As String = ""
+            If UserGetLabelDsc("Bursary2_BursaryDsc", result) = False Then
+                result = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("BursaryDsc", "Bursary")
+            End If
+            Return result
+        End Get
+    End Property
+
+    Public ReadOnly Property Bursary2_BursaryDsc_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("Bursary2_BursaryDsc")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                    Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
+                    Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Automatic
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.ReadOnly Then
+                        ' A Nothing description equals "" in VB, so an unresolved second bursary
+                        ' is hidden in read-only mode.
+                        If Bursary2_BursaryDsc = "" Then
+                            Return False
+                        Else
+                            Return True
+                        End If
+                    Else
+                        Return True
+                    End If
+                Case Else
+                    Return False
+            End Select
+        End Get
+    End Property
+
+    <VSEditor("tblBursary", "Archive")>
+    Public ReadOnly Property Bursary2_Archive As Boolean
+        Get
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
+                ' Boolean result: Nothing becomes False, so a missing second bursary looks the
+                ' same as one that is not archived.
+                Return Nothing
+            Else
+                If Bursary2_BursaryLK Is Nothing Then
+                    Return Nothing
+                Else
+                    Return Bursary2_BursaryLK.Archive
+                End If
+            End If
+        End Get
+    End Property
+
+    Public ReadOnly Property Bursary2_Archive_Label As String
+        Get
+            Dim result As String = ""
+            If UserGetLabelDsc("Bursary2_Archive", result) = False Then
+                result = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("Archive", "Archive")
+            End If
+            Return result
+        End Get
+    End Property
+
+    Public ReadOnly Property Bursary2_Archive_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("Bursary2_Archive")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                    Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
+                    Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Automatic
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.ReadOnly Then
+                        If Nullable.Equals(Bursary2_Archive, Nothing) Then
+                            Return False
+                        Else
+                            Return True
+                        End If
+                    Else
+                        Return True
+                    End If
+                Case Else
+                    Return False
+            End Select
+        End Get
+    End Property
+
+#End Region '"Properties"
+
+#Region "Xperios 13.0"
+
+#Region "Contact Lookup"
+
+    ''' <summary>
+    ''' Awaitable form of the booker contact load. Await it before reading Booker_ContactLK when the
+    ''' loaded entry is needed, because the property getter only starts loads and does not wait for
+    ''' them.
+    ''' </summary>
+    Public Async Function EnsureBooker_ContactLKLoadedAsync() As Task
+        Await Tortenix.Core.ViewModels.VMBase.EnsureLookupLoadedAsync(m_Booker_ContactLK, Booker_ContactLK)
+    End Function
+
+    'Contact lookup
+    Public Property Booker_ContactLK As LKContactViewModel
+        Get
+            ' The getter never blocks. When the cache is empty or holds another ID, it starts a
+            ' load on the thread pool and returns what m_Booker_ContactLK holds now. That can be
+            ' Nothing or the previous contact until the load has run.
+            If Booker IsNot Nothing Then
+                '--- get Booker_ContactLK from Booker
+                'if this viewmodel is different from the one stored in the private variable then reload it as the user must have just selected it
+                If m_Booker_ContactLK IsNot Nothing Then
+                    ' This reads as (ID = Booker) = False, meaning the cached contact belongs to a
+                    ' different ID.
+                    If m_Booker_ContactLK.ID = Booker = False Then
+                        'reload it
+                        System.Threading.Tasks.Task.Run(Async Function() Await Tortenix.Core.ViewModels.VMBase.EnsureLookupLoadedAsync(m_Booker_ContactLK, Booker_ContactLK))
+                    End If
+                Else
+                    '--- nothing has been loaded, so load it
+                    System.Threading.Tasks.Task.Run(Async Function() Await Tortenix.Core.ViewModels.VMBase.EnsureLookupLoadedAsync(m_Booker_ContactLK, Booker_ContactLK))
+                End If
+            Else
+                ' With no Booker the cached contact is dropped, so a later selection cannot be
+                ' answered from an older entry.
+                m_Booker_ContactLK = Nothing
+            End If
+            ' The returned value is read before any started load completes.
+            Return m_Booker_ContactLK
+        End Get
+        Set(value As LKContactViewModel)
+            ' The cache is replaced first. Setting Nothing clears it but leaves Booker unchanged.
+            m_Booker_ContactLK = value
+            If m_Booker_ContactLK IsNot Nothing Then
+                ' Only a changed ID, or a first selection when Booker is Nothing, writes Booker
+                ' and raises the modified flag. Picking the same contact again changes nothing.
+                If Booker = m_Booker_ContactLK.ID = False OrElse Booker Is Nothing Then
+                    Booker = m_Booker_ContactLK.ID
+                    'if we are attached as a collection item
+                    If Attached = True Then
+                        ' A collection item flags its parent collection instead of itself.
+                        ParentCollection.Modified = True
+                    Else
+                        Modified = True
+                    End If
+                End If
+            End If
+        End Set
+    End Property
+    Private m_Booker_ContactLK As LKContactViewModel
+
+    Public ReadOnly Property Booker_DisplayName As String
+        Get
+            ' Design mode returns a placeholder without touching the lookup or starting a load.
+            If Bootstrapper.IsDesignMode = True Then
+                Return "(DisplayName)"
+            Else
+                ' Every Booker field reads Booker_ContactLK. Each read while the cache is empty or
+                ' stale starts another background load and may return Nothing until one finishes.
+                If Booker_ContactLK Is Nothing Then
+                    Return Nothing
+                Else
+                    Return Booker_ContactLK.DisplayName
+                End If
+            End If
+        End Get
+    End Property
+
+    <VSEditor("tblContact", "ContactName", MaxLength:=100)>
+    Public ReadOnly Property Booker_ContactName As String
+        Get
+            If Bootstrapper.IsDesignMode = True Then
+                Return "(ContactName Value)"
+            Else
+                If Booker_ContactLK Is Nothing Then
+                    Return Nothing
+                Else
+                    Return Booker_ContactLK.ContactName
+                End If
+            End If
+        End Get
+    End Property
+
+    Public ReadOnly Property Booker_ContactName_Label As String
+        Get
+            Dim result As String = ""
+            ' A user label wins. Otherwise the language key "ContactName" is used, with "Contact
+            ' Name" as its default text.
+            If UserGetLabelDsc("Booker_ContactName", result) = False Then
+                result = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ContactName", "Contact Name")
+            End If
+            Return result
+        End Get
+    End Property
+
+    Public ReadOnly Property Booker_ContactName_Visible As Boolean
+        Get
+            ' Automatic hides the field only in read-only mode, and only when the contact name is
+            ' empty or Nothing. Any unexpected visibility result hides it.
+            Select Case UserCodeCheckVisibility("Booker_ContactName")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                    Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
+                    Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Automatic
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.ReadOnly Then
+                        ' A Nothing name equals "" in VB, so a contact not yet loaded is hidden in
+                        ' read-only mode.
+                        If Booker_ContactName = "" Then
+                            Return False
+                        Else
+                            Return True
+                        End If
+                    Else
+                        Return True
+                    End If
+                Case Else
+                    Return False
+            End Select
+        End Get
+    End Property
+
+    <VSEditor("tblContact", "Individual")>
+    Public ReadOnly Property Booker_Individual As Boolean
+        Get
+            If Bootstrapper.IsDesignMode = True Then
+                Return Nothing
+            Else
+                If Booker_ContactLK Is Nothing Then
+                    ' Boolean result: Nothing becomes False, so having no contact reads the same
+                    ' as a contact that is not an individual.
+                    Return Nothing
+                Else
+                    Return Booker_ContactLK.Individual
+                End If
+            End If
+        End Get
+    End Property
+
+    Public ReadOnly Property Booker_Individual_Label As String
+        Get
+            Dim result As String = ""
+            If UserGetLabelDsc("Booker_Individual", result) = False Then
+                result = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("Individual", "Individual")
+            End If
+            Return result
+        End Get
+    End Property
+
+    Public ReadOnly Property Booker_Individual_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("Booker_Individual")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                    Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
+                    Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Automatic
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.ReadOnly Then
+                        If Nullable.Equals(Booker_Individual, Nothing) Then
+                            Return False
+                        Else
+                            Return True
+                        End If
+                    Else
+                        Return True
+                    End If
+                Case Else
+                    Return False
+            End Select
+        End Get
+    End Property
+
+    <VSEditor("tblContact", "Title", MaxLength:=10)>
+    Public ReadOnly Property Booker_Title As String
+        Get
+            If Bootstrapper.IsDesignMode = True Then
+                Return "(Title Value)"
+            Else
+                If Booker_ContactLK Is Nothing Then
+                    ' With no contact loaded this returns Nothing, which the read-only visibility
+                    ' rule treats as empty.
+                    Return Nothing
+                Else
+                    Return Booker_ContactLK.Title
+                End If
+            End If
+        End Get
+    End Property
+
+    Public ReadOnly Property Booker_Title_Label As String
+        Get
+            Dim result As String = ""
+            If UserGetLabelDsc("Booker_Title", result) = False Then
+                result = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("Title", "Title")
+            End If
+            Return result
+        End Get
+    End Property
+
+    Public ReadOnly Property Booker_Title_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("Booker_Title")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                    Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
+                    Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Automatic
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.ReadOnly Then
+                        ' A Nothing or empty title hides the field only in read-only mode. Edit
+                        ' modes always show it.
+                        If Booker_Title = "" Then
+                            Return False
+                        Else
+                            Return True
+                        End If
+                    Else
+                        Return True
+                    End If
+                Case Else
+                    Return False
+            End Select
+        End Get
+    End Property
+
+    <VSEditor("tblContact", "FirstName", MaxLength:=30)>
+    Public ReadOnly Property Booker_FirstName As String
+        Get
+            If Bootstrapper.IsDesignMode = True Then
+                Return "(FirstName Value)"
+            Else
+                If Booker_ContactLK Is Nothing Then
+                    Return Nothing
+                Else
+                    Return Booker_ContactLK.FirstName
+                End If
+            End If
+        End Get
+    End Property
+
+    Public ReadOnly Property Booker_FirstName_Label As String
+        Get
+            Dim result As String = ""
+            If UserGetLabelDsc("Booker_FirstName", result) = False Then
+                result = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("FirstName", "First Name")
+            End If
+            Return result
+        End Get
+    End Property
+
+    Public ReadOnly Property Booker_FirstName_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("Booker_FirstName")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                    Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
+                    Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Automatic
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.ReadOnly Then
+                        If Booker_FirstName = "" Then
+                            Return False
+                        Else
+                            Return True
+                        End If
+                    Else
+                        Return True
+                    End If
+                Case Else
+                    Return False
+            End Select
+        End Get
+    End Property
+
+    <VSEditor("tblContact", "MiddleName", MaxLength:=30)>
+    Public ReadOnly Property Booker_MiddleName As String
+        Get
+            If Bootstrapper.IsDesignMode = True Then
+                Return "(MiddleName Value)"
+            Else
+                If Booker_ContactLK Is Nothing Then
+                    Return Nothing
+                Else
+                    Return Booker_ContactLK.MiddleName
+                End If
+            End If
+        End Get
+    End Property
+
+    Public ReadOnly Property Booker_MiddleName_Label As String
+        Get
+            Dim result As String = ""
+            If UserGetLabelDsc("Booker_MiddleName", result) = False Then
+                result = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("MiddleName", "Middle Name")
+            End If
+            Return result
+        End Get
+    End Property
+
+    Public ReadOnly Property Booker_MiddleName_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("Booker_MiddleName")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                    Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
+                    Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Automatic
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.ReadOnly Then
+                        If Booker_MiddleName = "" Then
+                            Return False
+                        Else
+                            Return True
+                        End If
+                    Else
+                        Return True
+                    End If
+                Case Else
+                    Return False
+            End Select
+        End Get
+    End Property
+
+    <VSEditor("tblContact", "LastName", MaxLength:=30)>
+    Public ReadOnly Property Booker_LastName As String
+        Get
+            If Bootstrapper.IsDesignMode = True Then
+                Return "(LastName Value)"
+            Else
+                If Booker_ContactLK Is Nothing Then
+                    Return Nothing
+                Else
+                    Return Booker_ContactLK.LastName
+                End If
+            End If
+        End Get
+    End Property
+
+    Public ReadOnly Property Booker_LastName_Label As String
+        Get
+            Dim result As String = ""
+            If UserGetLabelDsc("Booker_LastName", result) = False Then
+                result = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("LastName", "Last Name")
+            End If
+            Return result
+        End Get
+    End Property
+
+    Public ReadOnly Property Booker_LastName_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("Booker_LastName")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                    Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
+                    Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Automatic
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.ReadOnly Then
+                        If Booker_LastName = "" Then
+                            Return False
+                        Else
+                            Return True
+                        End If
+                    Else
+                        Return True
+                    End If
+                Case Else
+                    Return False
+            End Select
+        End Get
+    End Property
+
+    <VSEditor("tblContact", "KnownAs", MaxLength:=100)>
+    Public ReadOnly Property Booker_KnownAs As String
+        Get
+            If Bootstrapper.IsDesignMode = True Then
+                Return "(KnownAs Value)"
+            Else
+                If Booker_ContactLK Is Nothing Then
+                    Return Nothing
+                Else
+                    Return Booker_ContactLK.KnownAs
+                End If
+            End If
+        End Get
+    End Property
+
+    Public ReadOnly Property Booker_KnownAs_Label As String
+        Get
+            Dim result As String = ""
+            If UserGetLabelDsc("Booker_KnownAs", result) = False Then
+                result = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("KnownAs", "Known As")
+            End If
+            Return result
+        End Get
+    End Property
+
+    Public ReadOnly Property Booker_KnownAs_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("Booker_KnownAs")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                    Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
+                    Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Automatic
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.ReadOnly Then
+                        If Booker_KnownAs = "" Then
+                            Return False
+                        Else
+                            Return True
+                        End If
+                    Else
+                        Return True
+                    End If
+                Case Else
+                    Return False
+            End Select
+        End Get
+    End Property
+
+    <VSEditor("tblContact", "Email", MaxLength:=100)>
+    Public ReadOnly Property Booker_Email As String
+        Get
+            If Bootstrapper.IsDesignMode = True Then
+                Return "(Email Value)"
+            Else
+                If Booker_ContactLK Is Nothing Then
+                    Return Nothing
+                Else
+                    Return Booker_ContactLK.Email
+                End If
+            End If
+        End Get
+    End Property
+
+    Public ReadOnly Property Booker_Email_Label As String
+        Get
+            Dim result As String = ""
+            If UserGetLabelDsc("Booker_Email", result) = False Then
+                result = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("Email", "Email")
+            End If
+            Return result
+        End Get
+    End Property
+
+#End Region '"Contact Lookup"
+
+#End Region 'Xperios 13.0
+
+End Class

@@ -1,0 +1,3 @@
+Partial Public Class AuditionApplicantViewModel
+    Inherits PupilActivityViewModel
+End Class

@@ -1,0 +1,5 @@
+Public Class CallViewModel
+    Inherits BaseViewModel
+
+
+End Class

@@ -1,0 +1,75 @@
+Imports System.IO
+
+''' <summary>
+''' Describes one clipboard payload; Name turns its type into a display label.
+''' </summary>
+Public Class ClipboardContent
+
+  Public Enum ClipboardObjectTypeEnum
+    Unknown
+    AudioStream
+    FileList
+    Image
+    TextHTML
+    TextRTF
+    TextCSV
+    TextPlain
+    TextUnicode
+    TextXml
+    DataObject
+    ClipboardError
+  End Enum
+
+
+  Public Property ClipboardObjectType As ClipboardObjectTypeEnum
+
+  Public Property AudioStream As Stream
+
+  Public Property ImageByteArray As Byte()
+
+  Public Property FileList As List(Of String)
+
+  Public Property Text As String
+
+  Public Property DataObject As Object
+
+  Public ReadOnly Property Name As String
+    Get
+      ' TextRTF, ClipboardError and Unknown have no case of their own and all show as "Unknown".
+      Select Case ClipboardObjectType
+        Case ClipboardObjectTypeEnum.AudioStream
+          Return "Audio"
+
+        Case ClipboardObjectTypeEnum.DataObject
+          Return "Object"
+
+        Case ClipboardObjectTypeEnum.FileList
+          Return "File List"
+
+        Case ClipboardObjectTypeEnum.Image
+          Return "Image"
+
+        Case ClipboardObjectTypeEnum.TextCSV
+          Return "CSV"
+
+        Case ClipboardObjectTypeEnum.TextHTML
+          Return "HTML"
+
+        Case ClipboardObjectTypeEnum.TextPlain
+          Return "Text"
+
+        Case ClipboardObjectTypeEnum.TextUnicode
+          Return "Unicode Text"
+
+        Case ClipboardObjectTypeEnum.TextXml
+          Return "XML"
+
+        Case Else
+          Return "Unknown"
+
+      End Select
+    End Get
+  End Property
+
+
+End Class

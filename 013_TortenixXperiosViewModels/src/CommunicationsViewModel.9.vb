@@ -1,0 +1,18 @@
+Imports Tortenix.Xperios.DataProxy
+
+Imports System.Net.Mail
+Imports System.Net.Http
+
+Partial Public Class CommunicationsViewModel
+    Inherits DialogViewModel
+    Implements ViewModels.ICommunicationsViewModel
+
+    ''' <summary>
+    ''' Explicit values stay fixed even if the members are reordered.
+    ''' </summary>
+    Public Enum RecipientModeEnum
+        Normal = 0
+        List = 1
+    End Enum
+
+End Class

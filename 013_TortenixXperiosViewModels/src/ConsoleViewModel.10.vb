@@ -1,0 +1,30 @@
+Imports Tortenix.Xperios.Core
+Imports Tortenix.Xperios.Models
+Imports Tortenix.Xperios.ViewModels.Interfaces
+
+
+Partial Public Class ConsoleViewModel
+    Inherits BaseViewModel
+    Implements IConsoleViewModel
+    Implements IHelpPopup
+
+#Region "Enum Constants"
+
+    ''' <summary>
+    ''' Specifies the screen mode for the console window
+    ''' </summary>
+    Public Enum DashboardModeEnum
+        ''' <summary>
+        ''' Values count up from 0 in declaration order, so Home is the default; inserting or
+        ''' reordering members renumbers the rest.
+        ''' </summary>
+        Home
+        ReleaseNotes
+        Dashboards
+        GetStarted
+        KnowledgeBase
+    End Enum
+
+#End Region
+
+End Class

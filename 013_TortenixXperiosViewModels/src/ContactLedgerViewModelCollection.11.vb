@@ -1,0 +1,259 @@
+Imports Tortenix.Xperios.Core
+Imports Tortenix.Xperios.Models
+Imports Tortenix.Xperios.Models.XperiosEnums
+Imports Tortenix.Xperios.Core.Utility
+Imports VelneNor.SDKCore
+Imports System.Net.Mail
+Partial Public Class ContactLedgerViewModelCollection
+    Inherits ListBaseViewModelCollection(Of IContactLedgerViewModel)
+    Implements IContactLedgerViewModelCollection
+    Implements IExcelViewModel
+
+#Region " Private Methods "
+#End Region 'End of Private Methods region
+
+#Region " Public Methods "
+
+#Region " Recalculate Balance "
+
+#End Region
+
+    Private Async Function PrepareHireRecalculateAsync(DLInvoiceViewModel As DLInvoiceViewModel, DLInvoiceLineViewModel As DLInvoiceLineViewModel) As Task(Of ServerReplyContext)
+        'Call update on parent global ledger DL line - flag as processed
+        Me.ParentLedgerViewModel.ContactLedgerModel.UpdateDeliveryInvoiceLine(DLInvoiceLineViewModel, smgGlobal)
+
+        'Get current activity, post HH charges
+        Dim PupilActivityList As ServerObjectReplyContext(Of IPupilActivityViewModel) = Await RootViewModel.PupilEventsViewModelCollection.CurrentCollection.GetActivitiesAsync(DLInvoiceViewModel.PupilEventsViewModel.PupilEventID)
+        Dim PupilActivityViewModel As IPupilActivityViewModel = Nothing
+
+        If PupilActivityList.NoError Then
+            ' The first PostHireCharge activity is used. If the list call fails or none is found,
+            ' PupilActivityViewModel stays Nothing and no repost happens.
+            For Each PAViewModel As PupilActivityViewModel In PupilActivityList.ViewModelList
+                If PAViewModel.ActivityActionTypeEnum = ActivityActionTypeEnum.PostHireCharge Then
+                    PupilActivityViewModel = PAViewModel
+                    Exit For 'pupil event can normally only have one hire post
+                End If
+            Next
+        End If
+
+        'Repost post progress payment to re-calculate VAT components
+        Dim RecalculatePost As Boolean
+        RecalculatePost = Await DLInvoiceViewModel.ShouldRecalculateHireProgress(PupilActivityViewModel, DLInvoiceLineViewModel)
+
+        If RecalculatePost AndAlso Not PupilActivityViewModel Is Nothing Then
+            ' HireCompleted picks the allocation mode, and the restore post below uses the same
+            ' rule.
+            Dim reversePL As AllocationMode = If(PupilActivityViewModel.HireCompleted, AllocationMode.smaHireCompleted, AllocationMode.smaExactValue)
+            ' The reversal is the negated net charge, so 120.00 posts as -120.00. A zero charge
+            ' skips both posts.
+            Dim reverseValue As Decimal = -PupilActivityViewModel.ToProcessNetCharge
+            If PupilActivityViewModel.PostHireCharge AndAlso reverseValue <> 0 AndAlso reversePL <> AllocationMode.smaNotSet Then
+                Dim postDescription As String = "REV " & PupilActivityViewModel.ActivityDate.ToString("dd-MM-yyyy")
+                Dim retID As Integer
+                Dim postResult = Me.ParentLedgerViewModel.ContactLedgerModel.PostActivity(PupilActivityViewModel, postDescription, reversePL, reverseValue, retID)
+
+                If postResult.ErrorMessage = "" Then
+                    Dim restorePL As AllocationMode = If(PupilActivityViewModel.HireCompleted, AllocationMode.smaHireCompleted, AllocationMode.smaExactValue)
+
+                    ' The second post uses zero value and the reversal's retID. It runs only when
+                    ' the reversal reported no error.
+                    Dim restoreResult = Me.ParentLedgerViewModel.ContactLedgerModel.PostActivity(PupilActivityViewModel, "", restorePL, 0, retID)
+
+                    If restoreResult.ErrorMessage = "" Then
+                        PupilActivityViewModel.ReloadChildrenCollections()
+
+                        PupilActivityViewModel.PostRetainedUnrefreshedLedger = Me.ParentLedgerViewModel.ContactLedgerModel.GetRetainedUnrefreshedLedger(True)
+                        UpdatePupilActivity(PupilActivityViewModel)
+                    Else
+                        Return New ServerReplyContext(restoreResult, "Post Hire Activity", "")
+                    End If
+                Else
+                    Dim AllocationString As String = Utility.SplitResourceString(PL_ALLOCATIONS, BL_FIBREID, QPL_MANUAL, Nothing)
+                    Dim PLString As String = Utility.GetStringListItemRef(AllocationString, reversePL)
+
+                    ' This server message is matched case-insensitively and reworded with the
+                    ' amount and allocation name. Any other error returns straight away.
+                    If postResult.ErrorMessage.ToLower = "you have no unallocated value" Then
+                        postResult.SetError("Post Hire Activity", "There is insufficient unallocated value to unpost ledger charge of " & reverseValue.ToString("C") & " to " & PLString & " for this activity", "")
+                    Else
+                        Return New ServerReplyContext(postResult, "Post Hire Activity", "")
+                    End If
+                End If
+            End If
+        End If
+
+        Return New ServerReplyContext()
+    End Function
+    Private Async Function PreparePostReceiptAsync() As Task(Of ServerReplyContext)
+        'Search for a payment schedule...
+        Dim DefaultPaymentScheduleViewModel As PaymentScheduleViewModel
+        'the payment schedule does not contain DL ID, so get one and use whatever we get...
+        DefaultPaymentScheduleViewModel = Me.RootViewModel.PaymentSchedulesViewModelCollection.CurrentCollection.DefaultCollection.CurrentListViewModel
+
+        ' With no default schedule the error is shown, and a plain ServerReplyContext is still
+        ' returned.
+        If DefaultPaymentScheduleViewModel Is Nothing Then
+            Utilities.DisplayErrorMessage("Post DL Invoice", "Payment Schedule Page Layout is not configured correctly")
+            Return New ServerReplyContext
+        End If
+
+        Return New ServerReplyContext()
+    End Function
+    Private Async Function PostDLReceiptAddAsync(PostTransactionViewModel As PostTransactionViewModel) As Task(Of ServerReplyContext)
+        Dim defaultPaymentScheduleViewModel As PaymentScheduleViewModel
+
+        defaultPaymentScheduleViewModel = Me.RootViewModel.PaymentSchedulesViewModelCollection.CurrentCollection.DefaultCollection.CurrentListViewModel
+
+        If Not defaultPaymentScheduleViewModel Is Nothing Then
+            Dim PostAccountsIntegrationModel As PostAccountsIntegrationModel
+
+            ' A single payment takes its value from TransactionAccountValue. A split payment uses
+            ' the value its collection builds.
+            If PostTransactionViewModel.PostCreditViewModelCollection Is Nothing Then
+                PostAccountsIntegrationModel = PostTransactionViewModel.PostAccountsIntegrationViewModel.ToPostAccountsIntegrationModel()
+                PostAccountsIntegrationModel.TransValue = PostTransactionViewModel.TransactionAccountValue
+            Else
+                'Complex payment split....
+                PostAccountsIntegrationModel = PostTransactionViewModel.PostCreditViewModelCollection.ToPostAccountsIntegrationModel()
+            End If
+
+            Me.ParentLedgerViewModel.GetChildrenAsync()
+
+            ' A positive TransValue credits the account. A zero or negative value debits it.
+            If PostAccountsIntegrationModel.TransValue > 0 Then 'if credit (in or out of credit)
+                Me.ParentLedgerViewModel.ContactLedgerModel.CreditAccount(PostAccountsIntegrationModel)
+            Else
+                Me.ParentLedgerViewModel.ContactLedgerModel.DebitAccount(PostAccountsIntegrationModel)
+            End If
+
+            Dim result2 As PostAccountsIntegrationModel
+
+            ' The receipt goes to the default schedule and its default line. The credit card
+            ' authority flag is true only for ttCreditCardAuthority.
+            result2 = Me.ParentLedgerViewModel.ContactLedgerModel.PostReceiptAddition(PostAccountsIntegrationModel.CurrencyID, PostAccountsIntegrationModel.PostingValue1, PostAccountsIntegrationModel.PostingValue2, defaultPaymentScheduleViewModel.PaymentScheduleID, defaultPaymentScheduleViewModel.DefaultScheduleLineViewModel.PaymentScheduleLineID, PostAccountsIntegrationModel.PostingDate, PostAccountsIntegrationModel.TransactionType = TransTypeEnum.ttCreditCardAuthority)
+
+            If String.IsNullOrEmpty(result2.ErrorMessage) Then
+                Me.RootViewModel.PaymentSchedulesViewModelCollection.CurrentCollection.UpdateServer()
+
+                Await UpdateDLInvoiceReceiptBatch()
+
+                '5.22 - Occasional refresh error when posting Receipt from LL screen
+                If Me.RefreshViewModel Is Nothing Then
+                    Await Me.GetChildrenAsync()
+                Else
+                    Await Me.RefreshViewModel.GetChildrenAsync()
+                End If
+
+                'save changes to this ledger
+                Await Me.ParentLedgerViewModel.GetChildrenAsync()
+
+                Return ServerReplyContext.SharedSetTransactionError(result2, "Post Receipt on Account", PostTransactionViewModel.TransactionType).ToServerReplyContext
+            Else
+                Return New ServerReplyContext(result2, "Post Receipt on Account", "").ToServerReplyContext
+            End If
+        Else
+            ' The same plain reply is returned here as in PreparePostReceiptAsync when the layout
+            ' has no default schedule.
+            Utilities.DisplayErrorMessage("Post DL Invoice", "Payment Schedule Page Layout is not configured correctly")
+            Return New ServerReplyContext
+        End If
+    End Function
+    Private Async Function PostDelegateReturnedReceiptAsync(DLInvoiceViewModel As DLInvoiceViewModel) As Task(Of ServerReplyContext)
+        Dim defaultPaymentScheduleViewModel As PaymentScheduleViewModel
+
+        defaultPaymentScheduleViewModel = Me.RootViewModel.PaymentSchedulesViewModelCollection.CurrentCollection.DefaultCollection.CurrentListViewModel
+
+        If Not defaultPaymentScheduleViewModel Is Nothing Then
+            Dim result As PostAccountsIntegrationModel
+            'Call update on parent global ledger DL line - flag as processed
+            Me.ParentLedgerViewModel.ContactLedgerModel.UpdateDeliveryInvoiceLine(DLInvoiceViewModel.DLInvoiceLineViewModel, smgGlobal)
+
+            ' Both posting values are the absolute charge, so a charge of -50.00 posts as a
+            ' receipt of 50.00.
+            result = Me.ParentLedgerViewModel.ContactLedgerModel.PostReceiptAddition(DLInvoiceViewModel.CurrencyID, Math.Abs(DLInvoiceViewModel.DLInvoiceLineViewModel.ActualCharge), Math.Abs(DLInvoiceViewModel.DLInvoiceLineViewModel.ActualCharge), defaultPaymentScheduleViewModel.PaymentScheduleID, defaultPaymentScheduleViewModel.DefaultScheduleLineViewModel.PaymentScheduleLineID, DLInvoiceViewModel.ReturnedDate)
+
+            If String.IsNullOrEmpty(result.ErrorMessage) Then
+                Me.RootViewModel.PaymentSchedulesViewModelCollection.CurrentCollection.UpdateServer()
+
+                Return New ServerReplyContext(result, "Post Receipt on Account", "").ToServerReplyContext
+            Else
+                Return New ServerReplyContext(result, "Post Receipt on Account", "").ToServerReplyContext
+            End If
+        Else
+            Utilities.DisplayErrorMessage("Post DL Invoice", "Payment Schedule Page Layout is not configured correctly")
+            Return New ServerReplyContext
+        End If
+    End Function
+    Public Async Function AdvanceRetreatPaymentScheduleAsync(Param As String, DLInvoiceViewModel As DLInvoiceViewModel) As Task(Of ServerReplyContext)
+        Dim SelectedPaymentScheduleViewModel As PaymentScheduleViewModel
+        ' The invoice's PaymentScheduleID must match a schedule in its own collection, because the
+        ' next line reads the result directly.
+        SelectedPaymentScheduleViewModel = DLInvoiceViewModel.PaymentScheduleViewModelCollection.VmList.Where(Function(x) x.PaymentScheduleID = DLInvoiceViewModel.PaymentScheduleID).FirstOrDefault()
+
+        Dim CurrentScheduleLineViewModel As PaymentScheduleLineViewModel = SelectedPaymentScheduleViewModel.PaymentScheduleLineViewModelCollection.CurrentListViewModel
+        ' With no current line, or one with status "S", nothing is moved and no e-mail is sent.
+        If CurrentScheduleLineViewModel Is Nothing OrElse CurrentScheduleLineViewModel.Status = "S" Then
+            BaseViewModel.DisplayErrorMessage("Advance/Retreat Schedule Dates", "Selected Payment is already processed", True)
+            Return New ServerReplyContext
+        End If
+
+        Dim NewScheduleDate As Date = CurrentScheduleLineViewModel.ScheduleDate
+        ' Any Param other than "AdvanceSchedule" is treated as a retreat.
+        If Param = "AdvanceSchedule" Then
+            NewScheduleDate = NewScheduleDate.AddDays(1)
+        Else
+            ' Retreat never moves a date onto or before today. A date already at or before today
+            ' stays as it is, but the later lines are still re-spaced monthly from it.
+            If NewScheduleDate.Date > Now.Date Then
+                NewScheduleDate = NewScheduleDate.AddDays(-1)
+            End If
+        End If
+
+        Dim MonthOffset As Integer = 0
+        ' Only lines dated on or after the current line move, in date order, each one month after
+        ' the last. For example, advancing 10-Mar gives 11-Mar, 11-Apr, 11-May. AddMonths clamps
+        ' to month end, so 31-Jan plus one month becomes 28 or 29-Feb.
+        For Each ScheduleLineViewModel As PaymentScheduleLineViewModel In SelectedPaymentScheduleViewModel.PaymentScheduleLineViewModelCollection.VmList.Where(Function(x) x.ScheduleDate >= CurrentScheduleLineViewModel.ScheduleDate).OrderBy(Function(x) x.ScheduleDate)
+            ' The line's item model is loaded first when missing, before its dates are set.
+            If ScheduleLineViewModel.ItemModel Is Nothing Then
+                Await ScheduleLineViewModel.GetItemAsync(0)
+            End If
+            ScheduleLineViewModel.ScheduleDate = NewScheduleDate.AddMonths(MonthOffset)
+            ' DueDate is kept equal to ScheduleDate on every moved line.
+            ScheduleLineViewModel.DueDate = ScheduleLineViewModel.ScheduleDate
+            MonthOffset += 1
+        Next
+
+        ' Only the in-memory lines are changed here, and the root is flagged modified.
+        Me.RootViewModel.Modified = True
+
+        If XperiosViewModel.CurrentConfiguration.SendPaymentScheduleChangedEmail Then
+            Await Me.SendPaymentScheduleChangedEmailAsync(SelectedPaymentScheduleViewModel)
+        End If
+
+        Return New ServerReplyContext
+    End Function
+    Public Async Function ApplyActionToPaymentScheduleAsync(DLInvoiceViewModel As DLInvoiceViewModel, ScheduleAction As DLInvoiceViewModelCollection.ScheduleActionEnum) As Task(Of ServerReplyContext)
+        Dim result As ServerReplyContext
+
+        Await Me.LoadLookupsAsync()
+
+        ' Actions always allocate across the list, and the change e-mail follows the configuration
+        ' flag.
+        result = Await Me.CreateOrAddToPaymentScheduleAsync(DLInvoiceViewModel, DLInvoiceViewModelCollection.PaymentScheduleAllocationEnum.AllocateAcrossList, XperiosViewModel.CurrentConfiguration.SendPaymentScheduleChangedEmail, ScheduleAction)
+
+        If Not result.Success Then
+            ' A failure is re-titled with this action's name before being returned.
+            result.SetError("Apply Action to Payment Schedule", result, "")
+            Return result.ToServerReplyContext
+        End If
+
+        Me.RootViewModel.Modified = True
+
+        Return New ServerReplyContext
+    End Function
+
+#End Region 'End of Public Methods region
+
+End Class

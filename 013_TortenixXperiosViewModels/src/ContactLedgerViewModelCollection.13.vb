@@ -1,0 +1,137 @@
+Imports Tortenix.Xperios.Core
+Imports Tortenix.Xperios.Models
+Imports Tortenix.Xperios.DataProxy
+
+Partial Public Class ContactLedgerViewModelCollection
+    Inherits ListBaseViewModelCollection(Of IContactLedgerViewModel)
+    Implements IContactLedgerViewModelCollection, IExcelViewModel
+
+
+    Public Async Function ReSchedulePaymentDatesAsync(PaymentScheduleViewModel As PaymentScheduleViewModel, SendMail As Boolean) As Task(Of ServerReplyContext)
+
+        ' Lines with status "S" are excluded and never move. If every line is "S", or there are no
+        ' lines, nothing changes and no email is sent.
+        Dim FirstLine As PaymentScheduleLineViewModel = PaymentScheduleViewModel.PaymentScheduleLineViewModelCollection.VmList.Where(Function(x) x.Status <> "S").OrderBy(Function(x) x.ScheduleDate).FirstOrDefault()
+        If FirstLine Is Nothing Then
+            Return New ServerReplyContext()
+        End If
+
+        If FirstLine.ScheduleDate < DateTime.Now Then
+
+            Dim calendarDiff As TimeSpan = DateTime.Now - FirstLine.ScheduleDate
+            ' Shift is whole days overdue plus five. Example: earliest unpaid line due 3 days 4
+            ' hours ago gives 3 + 5 = 8 days, landing it about 5 days from now. Every unpaid line
+            ' moves by the same amount, so gaps between instalments are kept.
+            Dim daysdiff As Integer = calendarDiff.Days + 5
+
+            For Each Item In PaymentScheduleViewModel.PaymentScheduleLineViewModelCollection.VmList.Where(Function(x) x.Status <> "S").OrderBy(Function(y) y.ScheduleDate)
+                ' Each line is loaded before its date is changed.
+                Await Item.EnsureItemLoadedAsync()
+                Item.ScheduleDate = Item.ScheduleDate.AddDays(daysdiff)
+            Next
+            ' Refresh after all edits so the list re-sorts by the new dates without losing the
+            ' selected record.
+            PaymentScheduleViewModel.PaymentScheduleLineViewModelCollection.RefreshCollectionList(DataEnums.SetCurrentRecordEnum.KeepCurrent)
+        End If
+
+        ' This is outside the overdue check, so the email can go out even when no date was moved.
+        If SendMail AndAlso XperiosViewModel.CurrentConfiguration.SendPaymentScheduleChangedEmail Then
+            Await SendPaymentScheduleChangedEmailAsync(PaymentScheduleViewModel)
+        End If
+
+        Return New ServerReplyContext()
+    End Function
+
+    Private Async Function GetScheduledPaymentsValueAsync() As Task
+        ' 1. DebtorViewModel is Nothing - you must not call this before DebtorViewModel is available,
+        ' 2. Invoices are not yet loaded,
+        ' 3. PaymentSchedules are not yet loaded,
+        ' 4. Types of schedule (Deferred or Recurring) are not yet parsed.
+
+        If DebtorViewModel Is Nothing Then Return
+
+        Dim value As Decimal = 0
+
+        For Each invoice As DLInvoiceViewModel In InvoiceList.Where(AddressOf CreditOrInvoiceProvision)
+            If invoice.PaymentSchedule IsNot Nothing Then
+                Await invoice.LoadPaymentScheduleAsync()
+            End If
+        Next
+
+
+        For Each schedule As PaymentScheduleViewModel In PaymentScheduleViewModelCollection.VmList.Where(AddressOf DeferredOrRecurring)
+            ' Only schedules with status "H" or "A" count towards the total.
+            If schedule.Status = "H" Or schedule.Status = "A" Then
+                Await schedule.LoadPaymentScheduleLinesAsync()
+                value += schedule.PaymentScheduleLineViewModelCollection.VmList.Where(AddressOf ExcludeSuspendedAndDisabled).Sum(AddressOf SumAmount)
+            End If
+        Next
+
+        ' Always overwrites the previous figure, with 0 when no schedule qualifies.
+        DebtorViewModel.ScheduledPayments = value
+    End Function
+
+    Private Async Function SendPaymentScheduleHeldEmailAsync(PaymentScheduleViewModel As PaymentScheduleViewModel) As Task(Of ServerReplyContext)
+        Dim sEmailAddress As String = PaymentScheduleViewModel.Debtor_Email
+        Dim sNameEmail As String
+        Dim sScheduled As String
+        Dim sRequresUs As String
+        Dim sEnquiriesTel As String
+        Dim sFromEmailAddress As String
+
+        ' In VB a Nothing string equals "", so a missing address also skips recording the email.
+        If sEmailAddress = "" Then
+            Return New ServerReplyContext()
+        End If
+
+        sNameEmail = PaymentScheduleViewModel.DebtorEmailName
+        sScheduled = ""
+        sRequresUs = ""
+        ' Deleted lines and lines without an ItemModel are left out. Paid lines stay in the list
+        ' and are marked " - Paid".
+        For Each Item In PaymentScheduleViewModel.PaymentScheduleLineViewModelCollection.VmList.Where(Function(X) X.ItemModel IsNot Nothing AndAlso X.ItemModel.ObjectState <> DataEnums.ObjectStateEnum.Deleted).OrderBy(Function(y) y.ScheduleDate)
+            sScheduled = sScheduled & "<br>" & String.Format("{0:dd-MMM-yy}", Item.ScheduleDate) & "  " & String.Format("{0:c}", Item.Amount)
+            If Item.Status = "S" Then
+                sScheduled = sScheduled & " - Paid"
+            End If
+        Next
+
+
+        sRequresUs = "Your payment schedule is currently suspended and payments will not be taken"
+        sRequresUs = sRequresUs & "<br>" & "For futher details please log onto our portal and view your transactions"
+        sEnquiriesTel = XperiosViewModel.CurrentConfiguration.EnquiryTelNo
+        ' Sender order is the reply address for the debtor type, then FromEmail, then the current
+        ' user's own email.
+        If PaymentScheduleViewModel.Debtor_Individual Then
+            If XperiosViewModel.CurrentConfiguration.FinanceReplyEmailIndividual <> "" Then
+                sFromEmailAddress = XperiosViewModel.CurrentConfiguration.FinanceReplyEmailIndividual
+            Else
+                If XperiosViewModel.CurrentConfiguration.FromEmail = "" Then
+                    sFromEmailAddress = XperiosViewModel.CurrentUserModel.ContactModel.Email
+                Else
+                    sFromEmailAddress = XperiosViewModel.CurrentConfiguration.FromEmail
+                End If
+            End If
+        Else
+            If XperiosViewModel.CurrentConfiguration.FinanceReplyEmailOrganisation <> "" Then
+                sFromEmailAddress = XperiosViewModel.CurrentConfiguration.FinanceReplyEmailOrganisation
+            Else
+                If XperiosViewModel.CurrentConfiguration.FromEmail = "" Then
+                    sFromEmailAddress = XperiosViewModel.CurrentUserModel.ContactModel.Email
+                Else
+                    sFromEmailAddress = XperiosViewModel.CurrentConfiguration.FromEmail
+                End If
+            End If
+        End If
+        Dim sFromEmailAddressText As String = sFromEmailAddress
+        Dim UserContactID As Guid = XperiosViewModel.CurrentUserModel.ContactModel.ContactID
+        Dim sSubject As String = "Change of Payment Schedule for fees at " & XperiosViewModel.CurrentConfiguration.BusinessName
+        ' Seven fields are joined by "|" in this fixed order.
+        Dim sMessage As String = String.Format("{0}|{1}|{2}|{3}|{4}|{5}|{6}", sNameEmail, sScheduled, sRequresUs, WebPortal.WebPortalAddress(ProxyHelper.LiveOrTest(), XperiosViewModel.CurrentCustomerModel.CustomerPrefix), XperiosViewModel.CurrentConfiguration.BusinessName, sEnquiriesTel, sFromEmailAddressText)
+
+        Await ContactActivityViewModelCollection.AddContactActivityViewModelAsync(UserContactID, sFromEmailAddress, sEmailAddress, sSubject, MessageContentTemplateModel.MessageContentTypeEnum.PaymentScheduleDisabled, PaymentScheduleViewModel.Debtor, Nothing, Nothing, sMessage, 100002, PaymentScheduleViewModel.PaymentSchedule, Nothing, Nothing)
+
+        Return New ServerReplyContext()
+    End Function
+
+End Class

@@ -1,0 +1,222 @@
+Imports Tortenix.Xperios.Core
+Imports Tortenix.Xperios.Core.Constants
+Imports Tortenix.Xperios.Models
+Imports Tortenix.Xperios.Models.XperiosEnums
+Imports Tortenix.Xperios.Models.Constants
+
+Partial Public Class ContactLedgerViewModelCollection
+    Inherits ListBaseViewModelCollection(Of IContactLedgerViewModel)
+
+#Region "Reallocation"
+    ''' <summary>
+    ''' True only when the root is a ContactViewModel and the open section's inner tab is its
+    ''' Invoices tab.
+    ''' </summary>
+    Private Function OnInvoicesTab() As Boolean
+
+        ' This is an exact type match, so a subclass of ContactViewModel makes both tab checks
+        ' return False.
+        If RootViewModel.GetType Is GetType(ContactViewModel) Then
+            Dim _rootvm As ContactViewModel = CType(RootViewModel, ContactViewModel)
+            Select Case _rootvm.SelectedTabIndex
+                Case TabsEnum.TabPosts
+                    If _rootvm.DebtorViewModel.SelectedTabIndex = DebtorTabsEnum.Invoices Then Return True
+                Case TabsEnum.TeacherTab
+                    If _rootvm.TeacherViewModel.SelectedTabIndex = TeacherTabsEnum.Invoices Then Return True
+                Case TabsEnum.SchoolTab
+                    If _rootvm.SchoolViewModel.SelectedTabIndex = SectionTabsEnum.Invoices Then Return True
+                Case TabsEnum.SocietyTab
+                    If _rootvm.CentreViewModel.SelectedTabIndex = SectionTabsEnum.Invoices Then Return True
+            End Select
+        End If
+
+        Return False
+
+    End Function
+
+    ''' <summary>
+    ''' True only for the Ledger tab under the posts section; the other sections have no ledger case
+    ''' here.
+    ''' </summary>
+    Private Function OnLedgerTab() As Boolean
+
+        If RootViewModel.GetType Is GetType(ContactViewModel) Then
+            Dim _rootvm As ContactViewModel = CType(RootViewModel, ContactViewModel)
+            Select Case _rootvm.SelectedTabIndex
+                Case TabsEnum.TabPosts
+                    If _rootvm.DebtorViewModel.SelectedTabIndex = DebtorTabsEnum.Ledger Then Return True
+            End Select
+        End If
+
+        Return False
+
+    End Function
+
+    Private Function PrepareReAllocate() As ServerReplyContext
+
+        Dim _schrct As New ServerReplyContext
+        Dim _selctvm = CurrentListViewModel
+        ' Stays Nothing when not on the invoices tab, so the dialog then gets no source invoice.
+        Dim _tcvm As DLInvoiceViewModel = Nothing
+        Dim _debtorname As String
+
+        ' On the invoices tab the selected row is an invoice, and the posting to move is its
+        ' current related transaction. Elsewhere the selected row is itself the posting.
+        If OnInvoicesTab() Then
+            _tcvm = CType(CurrentListViewModel, DLInvoiceViewModel)
+            _selctvm = _tcvm.CurrentRelatedTransaction
+            _debtorname = _tcvm.Debtor_DisplayName
+        Else
+            _selctvm = CurrentListViewModel
+            ' The debtor name comes from the first invoice, so InvoiceList must not be empty; an
+            ' empty list leaves Nothing here and the member access throws.
+            _debtorname = CType(InvoiceList.FirstOrDefault, DLInvoiceViewModel).Debtor_DisplayName
+        End If
+
+        'Set up initial object
+        Dim _tempvm As New PostTransactionViewModel(RootViewModel, Me, _selctvm.TransType) With _
+                    {.DebtorName = _debtorname _
+                    , .DialogName = "Re-allocate Posting" _
+                    , .DLInvoiceViewModel = _tcvm _
+                    , .Narrative = "Reallocate: " & _selctvm.TransNo _
+                    , .TransValue = _selctvm.TransValue _
+                    , .IconPath = RootViewModel.ToolBarItems.
+                    Where(Function(x) x.ToolBarItemKey = "ReAllocate").FirstOrDefault.ButtonPath}
+
+        'Add new specific components
+        _tempvm.ShowHeading = True
+        _tempvm.AllocateFromContactLedgerViewModel = _selctvm
+        ' The target is the first non-deleted invoice whose InvoiceTransID equals the selected
+        ' row's TransID, or Nothing if none matches.
+        _tempvm.AllocateToDLInvoiceViewModel = CType(InvoiceList.
+        Where(Function(x) x.InvoiceTransID = CurrentListViewModel.TransID AndAlso Not x.IsDeleted).FirstOrDefault,  _
+            DLInvoiceViewModel)
+
+
+        Dim _view As Object = CType(Bootstrapper.Resolve(GetType(IViewLoader)), IViewLoader).GetDialogView("ucReAllocate", _tempvm)
+        Dim _dvm As New DisplayPanelViewModel() With {.View = _view, .ViewModel = _tempvm}
+
+        _tempvm.Modified = True
+        _tempvm.CloseAction = Sub()
+                                  DisplayContainerViewModel.FlyinPanelShow = False
+                              End Sub
+
+        'Save action
+        _tempvm.SaveAction = AddressOf ProcessReAllocateAction
+
+        ' The panel is assigned before it is shown, so the flyin opens on this dialog rather than
+        ' the previous one.
+        DisplayContainerViewModel.FlyinPanel = _dvm
+        DisplayContainerViewModel.FlyinPanelShow = True
+        _tempvm.ToolbarCoordinator.RefreshToolbarInline()
+
+        ' Nothing is posted here; ProcessReAllocateAction does that when the dialog is saved.
+        Return _schrct
+
+    End Function
+
+#End Region
+
+#Region "Post DL Refund"
+
+    Private Function PreparePostDLRefund() As ServerReplyContext
+
+        Dim _dlinvvm As DLInvoiceViewModel = CType(CurrentListViewModel, DLInvoiceViewModel)
+        ' The related transaction is taken to be the receipt, and its TransNo goes into both the
+        ' description and the narrative.
+        Dim _receipt As IContactLedgerViewModel = _dlinvvm.CurrentRelatedTransaction
+
+        Dim _tempvm As PostDLRefundViewModel = New PostDLRefundViewModel(RootViewModel, "Post Refund Request") With {
+            .RefundValue = _dlinvvm.RefundDue,
+            .TransDate = System.DateTime.Now.Date,
+            .RefundDsc = "Refund re Receipt " & _receipt.TransNo,
+            .Narrative = "Refund re Receipt " & _receipt.TransNo
+        }
+
+        'Initialise the refund object 
+        _tempvm.InitialiseViewModel()
+
+        Dim _view As Object = CType(Bootstrapper.Resolve(GetType(IViewLoader)), IViewLoader).GetDialogView("ucPostDLRefund", _tempvm)
+        Dim _dvm As New DisplayPanelViewModel() With {.View = _view, .ViewModel = _tempvm}
+
+        _tempvm.Modified = True
+        _tempvm.CloseAction = Sub()
+                                  DisplayContainerViewModel.FlyinPanelShow = False
+                              End Sub
+
+        _tempvm.SaveAction = AddressOf ProcessPostDLRefundRequest
+        DisplayContainerViewModel.FlyinPanel = _dvm
+        DisplayContainerViewModel.FlyinPanelShow = True
+        _tempvm.ToolbarCoordinator.RefreshToolbarInline()
+
+        Return New ServerReplyContext
+
+    End Function
+
+#End Region
+
+#Region "Invoice calcuulator"
+
+    Private Sub ShowCalculateDsc(DLInvoiceViewModel As DLInvoiceViewModel, _
+                                 DLInvoiceLineViewModel As DLInvoiceLineViewModel)
+
+
+        'Set up and load the dialog
+        Dim _tempvm As New DLInvoiceShowCalculate(RootViewModel, ParentViewModel) With {
+            .DLInvoiceLineViewModel = DLInvoiceLineViewModel,
+            .DLInvoiceViewModel = DLInvoiceViewModel
+        }
+
+        'Initialise the dialog object 
+        _tempvm.InitialiseViewModel()
+
+        Dim _view As Object = CType(Bootstrapper.Resolve(GetType(IViewLoader)), IViewLoader).GetDialogView("ucDLInvoiceShowCalculate", _tempvm)
+        Dim _dvm As New DisplayPanelViewModel() With {.View = _view, .ViewModel = _tempvm}
+
+        _tempvm.CloseAction = Sub()
+                                  DisplayContainerViewModel.FlyinPanelShow = False
+                              End Sub
+
+        ' The toolbar is refreshed before the panel is shown, so it opens with the current
+        ' buttons.
+        _tempvm.RefreshToolBar()
+
+        DisplayContainerViewModel.FlyinPanel = _dvm
+        DisplayContainerViewModel.FlyinPanelShow = True
+
+    End Sub
+
+#End Region
+
+#Region "Excel Export"
+
+    Private Function ExportStatement() As ServerReplyContext
+
+        Dim _excel As IExcelManager = CType(Bootstrapper.Resolve(GetType(IExcelManager)), IExcelManager)
+        ' Property names passed as the column map for the workbook.
+        Dim _map As New List(Of String) From {
+            "TransDate",
+            "TransTypeDsc",
+            "TransNo",
+            "TransLineNo",
+            "Narrative",
+            "DebitTransValue",
+            "CreditTransValue",
+            "Outstanding"}
+
+        Dim _list As New List(Of BaseViewModel)
+        ' Only the currently filtered rows are exported, not the whole list.
+        For Each _x As IContactLedgerViewModel In Me.VmFilteredList
+            ' Every row must derive from BaseViewModel, or this cast throws.
+            _list.Add(CType(_x, BaseViewModel))
+        Next
+
+        _excel.CreateWorkbookFromListOfViewModels(_list, _map)
+        _excel.OpenWorkbookInExcel()
+        Return New ServerReplyContext
+
+    End Function
+
+#End Region
+
+End Class

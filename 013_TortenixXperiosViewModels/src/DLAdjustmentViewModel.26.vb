@@ -1,0 +1,110 @@
+Option Strict On
+Option Explicit On
+Imports Tortenix.Xperios.Core
+Imports Tortenix.Xperios.Models
+Imports Tortenix.Xperios.DataProxy
+
+Partial Public Class DLAdjustmentViewModel
+    Inherits ContactLedgerViewModel
+
+    ''' <summary>
+    ''' The base class sees every command first; a command it has already processed is returned
+    ''' without running the cases below.
+    ''' </summary>
+    Public Overrides Async Function ExecuteCommandAsync(parameter As Object) As Task(Of CommandReplyContext)
+        Dim reply As CommandReplyContext = Await MyBase.ExecuteCommandAsync(parameter)
+        If reply.CommandProcessed Then
+            Return reply
+        End If
+
+        Select Case CStr(parameter)
+            Case "RemoveDiscountCodeID"
+                DiscountCodeID = Nothing
+                DiscountCodeAmt = 0
+                RaisePropertyChanged("DiscountCodeID_Visible")
+            Case "Reject"
+                reply = Await RejectAuthoriseCreditAsync()
+            Case "Authorise"
+                reply = Await AuthoriseCreditAsync()
+            Case Else
+                reply = Await MyBase.ExecuteCommandAsync(parameter)
+        End Select
+
+        Return reply
+    End Function
+
+    Public Async Function LoadItemAsync() As Task(Of ServerReplyContext)
+        Return Await EnsureItemLoadedAsync()
+    End Function
+
+    Public Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
+        If ItemModel Is Nothing Then
+            Return Await GetItemAsync(0)
+        End If
+        Return New ServerReplyContext()
+    End Function
+
+    Public Overloads Async Function GetItemAsync(id As Integer, includeDependantsMask As Integer) As Task(Of ServerReplyContext)
+        ' Stored before UpdateRequiredAsync so that the check and the load both use the new
+        ' mask.
+        Me.IncludeDependantsMask = includeDependantsMask
+        If Not Await UpdateRequiredAsync() Then
+            Return New ServerReplyContext()
+        End If
+
+        ' Lookups are loaded here only when no parent collection exists.
+        If ParentCollection Is Nothing Then
+            Me.LookupsLoaded = Await LoadLookupsAsync()
+        End If
+
+        BeforeGetItem()
+        Dim reply As ServerModelReplyContext(Of DLAdjustmentModel) = Await New DLAdjustmentProxy(UseMaster, False).GetDLAdjustmentModelAsync(id)
+        If reply.Success Then
+            ' A successful call with no model is reported as a failure; for id 42 the message
+            ' reads "DLAdjustment with ID 42 not found".
+            If reply.Model Is Nothing Then
+                reply.ResultInformation = ""
+                reply.Success = False
+                reply.ErrorContext = New ErrorContext(String.Format("DLAdjustment with ID {0} not found", id), "", "")
+                Return reply.ToServerReplyContext()
+            End If
+
+            ' Modified is cleared only after the linked tables and the after-load hook have
+            ' run, so values set while loading do not mark the item as edited.
+            ItemModel = reply.Model
+            Await LoadLinkedTablesAsync()
+            Await AfterGetItemAsync()
+            Modified = False
+        End If
+
+        Return reply.ToServerReplyContext()
+    End Function
+
+    Public Async Function LoadLinkedTablesAsync() As Task(Of ServerReplyContext)
+        Return Await Task.FromResult(New ServerReplyContext())
+    End Function
+
+    Public Async Function AfterGetItemAsync() As Task(Of ServerReplyContext)
+        Return Await Task.FromResult(New ServerReplyContext())
+    End Function
+
+    Public Async Function UpdateAsync() As Task(Of ServerReplyContext)
+        Dim reply As ServerReplyContext = Await BeforeUpdateUserCodeAsync()
+        ' Each stage runs only if the previous one succeeded. Modified is cleared only when
+        ' all of them succeed.
+        If reply.Success Then
+            Dim proxy As New DLAdjustmentProxy(UseMaster, False)
+            reply = Await proxy.UpdateDLAdjustmentModelAsync(ItemModel)
+            If reply.Success Then
+                reply = Await AfterUpdateUserCodeAsync()
+                If reply.Success Then
+                    Modified = False
+                    Await UpdateLKDataAsync(proxy)
+                End If
+            End If
+        End If
+
+        Return reply
+    End Function
+
+End Class

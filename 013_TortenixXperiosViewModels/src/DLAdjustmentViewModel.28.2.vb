@@ -1,0 +1,310 @@
+Imports Tortenix.Core
+Imports Tortenix.Core.ViewModels
+Imports Tortenix.Xperios.Models
+Imports Tortenix.Xperios.DataProxy
+
+''' <summary>
+''' View model for a debtor ledger adjustment. It saves the adjustment, then mirrors additions,
+''' changes and deletions to the master environment.
+''' </summary>
+Public Class DLAdjustmentViewModel
+	Inherits ContactLedgerViewModel
+
+#Region " Public Constructors "
+
+	''' <summary>
+	''' Constructor
+	''' </summary>
+	Public Sub New()
+
+	End Sub
+
+#End Region
+
+#Region " Protected Overrides Methods "
+
+#Region " BaseViewModel overrides "
+
+#Region " Add event handlers "
+
+	Protected Overrides Sub AddEventHandlers()
+		' This overload of Add Event Handlers only exists for classes that inherit other ViewModel classes
+
+		' Call MyBase.AddEventHandlers() first to establish inherited event handlers in this inherited class
+		' This overload also ensures that all control event handlers in inherited forms are also established
+
+		MyBase.AddEventHandlers()
+
+		' Now Add any specific event handlers for this view model that need to be established here
+
+	End Sub
+
+#End Region
+
+#Region " Remove event handlers "
+
+	Protected Overrides Sub RemoveEventHandlers()
+		' This overload of Remove Event Handlers only exists for classes that inherit other ViewModel classes
+
+		' Call MyBase.RemoveEventHandlers() first to remove inherited event handlers in this inherited class
+
+		MyBase.RemoveEventHandlers()
+
+		' Now Remove any specific event handlers for this view model that need to be removed here
+
+	End Sub
+
+#End Region
+
+#End Region
+
+#End Region
+
+#Region " IDataRecordViewModel Implementation "
+
+	''' <summary>
+	''' A destructive update to the Database.
+	''' </summary>
+	''' <returns>The server reply.</returns>
+	Public Overrides Async Function BeforeUpdateUserCodeAsync() As Task(Of ServerReplyContext)
+		' Replacement for overridden method.
+#Region " Perform pre-processing prior to updating the Database "
+
+		' The base checks run first. Any failure returns before the adjustment is written, so no
+		' update or sync happens.
+		Dim Reply As ServerReplyContext
+
+		' Is this a DL_Adjustment?
+        Reply = Await MyBase.BeforeUpdateUserCodeAsync()
+
+        ' Are we good to proceed?
+        If Not Reply.Success Then Return Reply
+
+		' Update the DL_Adjustment
+		Dim Proxy As New DLAdjustmentProxy(MyBase.UseMaster, False)
+		' The ledger is synchronised only after this save succeeds.
+		Reply = Await Proxy.UpdateDLAdjustmentAsync(ItemModel)
+
+		' Good to continue?
+		If Not Reply.Success Then Return Reply
+
+		' Perform any additional processing
+		Reply = Await AfterUpdateUserCodeAsync()
+
+		' Good to continue?
+		If Not Reply.Success Then Return Reply
+
+		' Update the Ledger
+		Modified = False
+		' Modified is cleared before the environment sync, and the sync's outcome does not change
+		' the Reply returned to the caller.
+		Await UpdateLKDataAsync(Proxy)
+
+		Return Reply
+
+#End Region
+
+	End Function
+
+	''' <summary>
+	''' Performs additional processing after the DL_Adjustment has been updated.
+	''' </summary>
+	''' <returns>A Task(of ServerReplyContext) object.</returns>
+	Protected Overrides Async Function AfterUpdateUserCodeAsync() As Task(Of ServerReplyContext)
+
+#Region " Perform additional processing "
+
+		' Any failure returned here stops the update before the ledger is synchronised.
+		Return Await Task.FromResult(New ServerReplyContext())
+
+#End Region
+
+	End Function
+
+	''' <summary>
+	''' Updates the LK data in this <see cref="DLAdjustmentViewModel"/>,
+	''' synchronising the DL_Adjustment between environments.
+	''' </summary>
+	''' <param name="Proxy">The proxy used to update the DL_Adjustment.</param>
+	Private Async Function UpdateLKDataAsync(Proxy As DLAdjustmentProxy) As Task
+
+		' Added or changed rows send a full snapshot built from this view model's current values,
+		' while deleted rows send only TransID. A row that is neither sends nothing.
+		If ItemModel.WasAddedOrModified() Then
+
+			' Copy the DL_Adjustment to be synchronised
+			Dim SyncModel As New DLAdjustmentModel With {
+				.TransID = Me.TransID,
+				.TransNo = Me.TransNo,
+				.TransType = Me.TransType,
+				.TransDate = Me.TransDate,
+				.Debtor = Me.Debtor,
+				.Status = Me.Status,
+				.AcademicYear = Me.AcademicYear,
+				.AcademicYearTerm = Me.AcademicYearTerm,
+				.InvoiceTransID = Me.InvoiceTransID,
+				.Tags = Me.Tags,
+				.CreatedBy = Me.CreatedBy,
+				.AuthorisedDate = Me.AuthorisedDate,
+				.AuthorisedBy = Me.AuthorisedBy,
+				.CreditReason = Me.CreditReason,
+				.VATCode = Me.VATCode,
+				.VATRate = Me.VATRate,
+				.Cost = Me.Cost,
+				.Subsidy = Me.Subsidy,
+				.SubsidyAmt = Me.SubsidyAmt,
+				.SubsidyTransLineID = Me.SubsidyTransLineID,
+				.Bursary1 = Me.Bursary1,
+				.Bursary2 = Me.Bursary2,
+				.Bursary1Amt = Me.Bursary1Amt,
+				.Bursary2Amt = Me.Bursary2Amt,
+				.Remission = Me.Remission,
+				.RemissionAmt = Me.RemissionAmt,
+				.DiscountCodeID = Me.DiscountCodeID,
+				.DiscountCodeAmt = Me.DiscountCodeAmt,
+				.DiscountDsc = Me.DiscountDsc,
+				.SiblingDiscountType = Me.SiblingDiscountType,
+				.SiblingDiscountValue = Me.SiblingDiscountValue,
+				.SiblingDiscount = Me.SiblingDiscount,
+				.MultiDiscountType = Me.MultiDiscountType,
+				.MultiDiscountValue = Me.MultiDiscountValue,
+				.MultiDiscount = Me.MultiDiscount,
+				.Discount = Me.Discount,
+				.GoodsValue = Me.GoodsValue,
+				.VATValue = Me.VATValue,
+				.Narrative = Me.Narrative,
+				.LedgerCode = Me.LedgerCode,
+				.AdjReason = Me.AdjReason,
+				.ServiceType = Me.ServiceType,
+				.SourceType = Me.SourceType.Value,
+				.SourceID = Me.SourceID,
+				.ActivityRate = Me.ActivityRate,
+				.PupilID = Me.PupilID,
+				.Reference = Me.Reference
+			}
+
+			' The same proxy, built with this view model's UseMaster setting, copies the snapshot
+			' to the master environment.
+			Await Proxy.UpdateDLAdjustmentToSyncAsync(True, SyncModel)
+
+		ElseIf ItemModel.WasDeleted() Then
+
+			' Only the key is needed to remove the row from the master environment.
+			Await Proxy.DeleteDLAdjustmentToSyncAsync(True, Me.TransID)
+
+		End If
+
+	End Function
+
+
+#Region " IDataRecordViewModelLookupPopulation "
+
+	''' <summary>
+	''' Populates the Lookups in this <see cref="IDataRecordViewModel"/>.
+	''' </summary>
+	''' <returns>True if successful, false otherwise.</returns>
+	Protected Overrides Async Function PopulateLookupsAsync() As Task(Of Boolean)
+
+#Region " Base Lookups "
+
+		' Populate any parent items Lookups
+		Await MyBase.PopulateLookupsAsync()
+
+#End Region
+
+		' Lookups are marked loaded whatever the base population returned.
+		LookupsLoaded = True
+		Return True
+
+	End Function
+
+	''' <summary>
+	''' Populates the Debtor Lookup in this DLAdjustmentViewModel.
+	''' </summary>
+    Protected Overrides Async Function PopulateDebtor_DebtorLookupAsync() As Task
+
+        ' A cached lookup whose ID matches Debtor is reused. A changed Debtor forces a reload.
+        If Me.m_Debtor_DebtorLK IsNot Nothing Then
+
+            ' Has the Debtor_DebtorLK already been selected?
+            If Me.m_Debtor_DebtorLK.ID = Me.Debtor Then
+                Exit Function
+            End If
+
+        End If
+
+        Dim reply = Await New DebtorProxy(MyBase.UseMaster, False).DebtorLookupItemAsync(Debtor)
+
+        ' On failure the previous lookup stays in place and no change notifications are raised.
+        If Not reply.Success Then
+            BaseViewModel.DisplayErrorMessage("Lookup Debtor", reply.ErrorContext, Nothing)
+            Exit Function
+        End If
+
+        Me.m_Debtor_DebtorLK = New LKDebtorViewModel With {
+            .LKDebtorModel = reply.Model
+            }
+
+        ' Both properties depend on the lookup, so bindings to either must refresh.
+        RaisePropertyChanged(NameOf(Debtor_DebtorLK))
+        RaisePropertyChanged(NameOf(Debtor_DisplayName))
+
+        LookupPopulated(NameOf(Debtor_DebtorLK))
+
+    End Function
+
+	''' <summary>
+	''' Need to mimic the EnsureTransLineID_TransLineLKLoaded when Pupil 'Contact'
+	''' is not populated as it's value was not used in a LookupTable to populate it.
+	''' </summary>
+	Public Overrides Async Function EnsurePupilID_PupilLKLoadedAsync() As Task
+
+		' The base load runs first. This override then fetches the pupil contact only when PupilID
+		' has a value and no cached contact matches it.
+		Await MyBase.EnsurePupilID_PupilLKLoadedAsync()
+		If Not Me.PupilID.HasValue Then Exit Function
+		If LKPupilContactViewModel IsNot Nothing AndAlso LKPupilContactViewModel.ID = Me.PupilID Then Exit Function
+
+		Dim Reply = Await New ContactProxy().ContactLookupItemAsync(Me.PupilID.Value)
+		' On failure the previous LKPupilContactViewModel is kept.
+		If Not Reply.Success Then
+			BaseViewModel.DisplayErrorMessage("Get Pupil Details", Reply.ErrorContext, Nothing)
+			Exit Function
+		End If
+
+		' Create a new ViewModel to contain the returned Model, so as to preserve any Expanded data
+		LKPupilContactViewModel = New LKContactViewModel With {.LKContactModel = Reply.Model}
+
+	End Function
+
+	''' <summary>
+	''' Ensures that the <see cref="ContactLedgerViewModel.Debtor_DebtorLK"/> (LKDebtorViewModel Lookup for Debtor) exists in the DebtorLookup list, supporting async operations.
+	''' </summary>
+	Public Overrides Async Function EnsureDebtor_DebtorLKLoadedAsync() As Task
+
+		Await MyBase.EnsureDebtor_DebtorLKLoadedAsync()
+		Exit Function
+
+	End Function
+
+#End Region
+
+#End Region
+
+#Region " Commands "
+
+#Region " Refresh "
+
+
+	Public Overrides Sub Refresh()
+
+		Call MyBase.Refresh()
+		Exit Sub
+
+	End Sub
+
+#End Region
+
+#End Region
+
+End Class

@@ -1,0 +1,780 @@
+#If NETCOREAPP Or NETSTANDARD Then
+#Else
+Imports System.ObjectModel
+#End If
+Imports Tortenix.Core
+Imports Tortenix.Core.DataProxy
+Imports Tortenix.Core.ViewModels
+Imports Tortenix.Xperios.Models
+Imports Tortenix.Xperios.Shared.ViewModels
+
+
+Partial Public Class DLAdjustmentViewModel
+    Inherits ContactLedgerViewModel
+
+#Region "ViewModel Properties"
+
+    Public Overrides ReadOnly Property Narrative_Label As String
+        Get
+            Dim displayLabel As String = ""
+            ' A user-defined label takes precedence. Otherwise the language table is used,
+            ' with the English text as the default when no entry exists.
+            If Not Me.UserGetLabelDsc("Narrative", displayLabel) Then
+                displayLabel = XperiosLanguage.GetLanguageString("Narrative", "Narrative")
+            End If
+            Return displayLabel
+        End Get
+    End Property
+
+    Public Overrides ReadOnly Property Narrative_Visible As Boolean
+        Get
+            Dim retVal As Boolean
+            ' autoDontShow and any unlisted value hide the field, and Show always shows it.
+            ' autoShowIfNotNothing hides it only in view mode when it is empty. In any other
+            ' view mode it stays visible so it can be filled in.
+            Select Case Me.UserCodeCheckVisibility("Narrative")
+                Case Is = TortenixCoreEnums.CheckVisibilityEnum.autoDontShow
+                    retVal = False
+                Case Is = TortenixCoreEnums.CheckVisibilityEnum.Show
+                    retVal = True
+                Case Is = TortenixCoreEnums.CheckVisibilityEnum.autoShowIfNotNothing
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.ViewMode_View Then
+                        ' In Visual Basic a Nothing string compares equal to "", so an unset
+                        ' narrative hides the field as well as an empty one.
+                        If Me.Narrative = "" Then retVal = False Else retVal = True
+
+                    Else
+                        retVal = True
+                    End If
+                Case Else
+                    retVal = False
+            End Select
+            Return retVal
+        End Get
+    End Property
+
+    Public Overrides ReadOnly Property Narrative_ToolTip As String
+        Get
+            Dim displayTip As String = Me.UserDefinedToolTip("Narrative")
+            If displayTip = "" Then displayTip = ""
+            Return displayTip
+        End Get
+    End Property
+
+    <VSEditor("tblDLAdjustment", "PupilID")>
+    Public Property PupilID As Guid?
+        Get
+            ' Design mode returns a fixed placeholder, so the field can render without a
+            ' model.
+            If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
+            ' Values come from the item model first, then from the lookup view model by field
+            ' name. With neither present, the field reads as Nothing.
+            If Me.ItemModel IsNot Nothing Then
+                If Me.ItemModel.PupilID.HasValue Then
+                    Return Me.ItemModel.PupilID
+                Else
+                    Return Nothing
+                End If
+            ElseIf Me.LKDLAdjustmentViewModel IsNot Nothing Then
+                ' The key string has to match the field name exactly, because nothing checks
+                ' it at compile time.
+                Return Me.LKDLAdjustmentViewModel.GetValue(Of Guid?)("PupilID")
+            Else
+                Return Nothing
+            End If
+
+        End Get
+        Set(ByVal value As Guid?)
+            ' With no item model, the lookup view model only feeds the getter. An assignment
+            ' made then is dropped without notice, and nothing is marked modified.
+            If Me.ItemModel Is Nothing Then Exit Property
+            ' This is read before ChangePropertyValue touches the model field, so
+            ' PropertyModified receives the value the field held before this assignment.
+            Dim origValue As Guid? = Me.ItemModel.PupilID
+            If Me.ChangePropertyValue(Of Guid?)(Me.ItemModel.PupilID, value, "PupilID") Then
+                Me.RaisePropertyChanged("PupilID")
+                ' PupilID_Visible depends on whether PupilID is Nothing in view mode, so it is
+                ' refreshed with the value, along with PupilID_PupilIDLK.
+                Me.RaisePropertyChanged("PupilID_Visible")
+                Me.RaisePropertyChanged("PupilID_PupilIDLK")
+
+            End If
+            ' These steps run whether or not ChangePropertyValue reported a change. Assigning
+            ' the current value again still marks the item, its parent collection (when
+            ' attached) and this view model as modified, and still records a PropertyModified
+            ' entry.
+            Me.ItemModel.MarkAsModified()
+            If Me.Attached Then Me.ParentCollection.Modified = True
+            Me.Modified = True
+            Call PropertyModified(Of Guid?)("PupilID", origValue, True)
+        End Set
+    End Property
+
+    Public ReadOnly Property PupilID_Label As String
+        Get
+            Dim displayLabel As String = ""
+            If Not Me.UserGetLabelDsc("PupilID", displayLabel) Then
+                displayLabel = XperiosLanguage.GetLanguageString("PupilID", "Pupil ID")
+            End If
+            Return displayLabel
+        End Get
+    End Property
+
+    Public Property PupilID_IsChecked As Boolean
+        Get
+            ' This is derived from the value rather than stored, so it is True only while a
+            ' pupil is set.
+            Return Me.PupilID.HasValue
+        End Get
+        Set(ByVal value As Boolean)
+            Dim origValue As Boolean
+            origValue = Me.PupilID.HasValue
+            ' Checking the box does not assign a pupil. The getter reads the value, so it
+            ' still reports False until a pupil is set.
+            If Not value Then Me.PupilID = Nothing
+            Call Me.RaisePropertyChanged("PupilID_IsChecked")
+            Call Me.RaisePropertyChanged("PupilID_Visible")
+            Call Me.PropertyModified(Of Boolean)("PupilID_IsChecked", origValue, True)
+        End Set
+    End Property
+
+    Public ReadOnly Property PupilID_Visible As Boolean
+        Get
+            Dim retVal As Boolean
+            Select Case Me.UserCodeCheckVisibility("PupilID")
+                Case Is = TortenixCoreEnums.CheckVisibilityEnum.autoDontShow
+                    retVal = False
+                Case Is = TortenixCoreEnums.CheckVisibilityEnum.Show
+                    retVal = True
+                Case Is = TortenixCoreEnums.CheckVisibilityEnum.autoShowIfNotNothing
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.ViewMode_View Then
+                        If Me.PupilID Is Nothing Then retVal = False Else retVal = True
+
+                    Else
+                        retVal = True
+                    End If
+                Case Else
+                    retVal = False
+            End Select
+            Return retVal
+        End Get
+    End Property
+
+    Public ReadOnly Property PupilID_ToolTip As String
+        Get
+            Dim displayTip As String = Me.UserDefinedToolTip("PupilID")
+            If displayTip = "" Then displayTip = ""
+            Return displayTip
+        End Get
+    End Property
+
+    <VSEditor("tblDLAdjustment", "Reference", MaxLength:=100)>
+    Public Property Reference As String
+        Get
+            ' Design mode returns placeholder text in place of a stored reference.
+            If Bootstrapper.IsDesignMode Then Return "(Reference Value)"
+            If Me.ItemModel IsNot Nothing Then Return Me.ItemModel.Reference
+            If Me.LKDLAdjustmentViewModel IsNot Nothing Then
+                Return Me.LKDLAdjustmentViewModel.GetValue(Of String)("Reference")
+            Else
+                Return Nothing
+            End If
+
+        End Get
+        Set(ByVal value As String)
+            ' Nothing is ignored, so Reference cannot be set back to Nothing through this
+            ' setter. An empty string is accepted and stored.
+            If value Is Nothing Then Exit Property
+            If Me.ItemModel Is Nothing Then Exit Property
+            Dim origValue As String = Me.ItemModel.Reference
+            If Me.ChangePropertyValue(Of String)(Me.ItemModel.Reference, value, "Reference") Then
+                Me.RaisePropertyChanged("Reference")
+
+            End If
+            Me.ItemModel.MarkAsModified()
+            If Me.Attached Then Me.ParentCollection.Modified = True
+            Me.Modified = True
+            Call PropertyModified(Of String)("Reference", origValue, True)
+        End Set
+    End Property
+
+    Public ReadOnly Property Reference_Label As String
+        Get
+            Dim displayLabel As String = ""
+            If Not Me.UserGetLabelDsc("Reference", displayLabel) Then
+                displayLabel = XperiosLanguage.GetLanguageString("Reference", "Reference")
+            End If
+            Return displayLabel
+        End Get
+    End Property
+
+    Public ReadOnly Property Reference_Visible As Boolean
+        Get
+            Dim retVal As Boolean
+            Select Case Me.UserCodeCheckVisibility("Reference")
+                Case Is = TortenixCoreEnums.CheckVisibilityEnum.autoDontShow
+                    retVal = False
+                Case Is = TortenixCoreEnums.CheckVisibilityEnum.Show
+                    retVal = True
+                Case Is = TortenixCoreEnums.CheckVisibilityEnum.autoShowIfNotNothing
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.ViewMode_View Then
+                        ' A Nothing reference and an empty one both compare equal to "", so
+                        ' either hides the field in view mode.
+                        If Me.Reference = "" Then retVal = False Else retVal = True
+
+                    Else
+                        retVal = True
+                    End If
+                Case Else
+                    retVal = False
+            End Select
+            Return retVal
+        End Get
+    End Property
+
+    Public ReadOnly Property Reference_ToolTip As String
+        Get
+            Dim displayTip As String = Me.UserDefinedToolTip("Reference")
+            If displayTip = "" Then displayTip = ""
+            Return displayTip
+        End Get
+    End Property
+
+    <VSEditor("tblDLAdjustment", "Remission")>
+    Public Property Remission As Guid?
+        Get
+            If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
+            If Me.ItemModel IsNot Nothing Then
+                If Me.ItemModel.Remission.HasValue Then
+                    Return Me.ItemModel.Remission
+                Else
+                    Return Nothing
+                End If
+            ElseIf Me.LKDLAdjustmentViewModel IsNot Nothing Then
+                Return Me.LKDLAdjustmentViewModel.GetValue(Of Guid?)("Remission")
+            Else
+                Return Nothing
+            End If
+
+        End Get
+        Set(ByVal value As Guid?)
+            If Me.ItemModel Is Nothing Then Exit Property
+            Dim origValue As Guid? = Me.ItemModel.Remission
+            If Me.ChangePropertyValue(Of Guid?)(Me.ItemModel.Remission, value, "Remission") Then
+                Me.RaisePropertyChanged("Remission")
+                Me.RaisePropertyChanged("Remission_Visible")
+                ' Visibility and the remission lookup property both depend on this value, so
+                ' they are refreshed with it.
+                Me.RaisePropertyChanged("Remission_RemissionLK")
+
+            End If
+            Me.ItemModel.MarkAsModified()
+            If Me.Attached Then Me.ParentCollection.Modified = True
+            Me.Modified = True
+            Call PropertyModified(Of Guid?)("Remission", origValue, True)
+        End Set
+    End Property
+
+    Public ReadOnly Property Remission_Label As String
+        Get
+            Dim displayLabel As String = ""
+            If Not Me.UserGetLabelDsc("Remission", displayLabel) Then
+                displayLabel = XperiosLanguage.GetLanguageString("Remission", "Remission")
+            End If
+            Return displayLabel
+        End Get
+    End Property
+
+    Public Property Remission_IsChecked As Boolean
+        Get
+            ' This is derived from the value, so it is True only while a remission is set.
+            Return Me.Remission.HasValue
+        End Get
+        Set(ByVal value As Boolean)
+            Dim origValue As Boolean
+            origValue = Me.Remission.HasValue
+            If Not value Then
+                Me.Remission = Nothing
+            ElseIf Me.AvailableRemissionLK.Count = 0 Then
+                BaseViewModel.DisplayMessage("Select " & Me.Remission_Label, "No 'Remissions' found. Please close this form and define at least one 'Remission' in order to select this option")
+            Else
+                ' When checked, the first available remission is selected as the starting
+                ' value.
+                Me.Remission_RemissionLK = Me.AvailableRemissionLK(0)
+
+                Call Me.RaisePropertyChanged("Remission_RemissionLK")
+
+            End If
+            Call Me.RaisePropertyChanged("Remission_IsChecked")
+            ' Visibility is refreshed because unchecking clears Remission, which can hide the
+            ' field in view mode.
+            Call Me.RaisePropertyChanged("Remission_Visible")
+            Call Me.PropertyModified(Of Boolean)("Remission_IsChecked", origValue, True)
+        End Set
+    End Property
+
+    Public ReadOnly Property Remission_Visible As Boolean
+        Get
+            Dim retVal As Boolean
+            Select Case Me.UserCodeCheckVisibility("Remission")
+                Case Is = TortenixCoreEnums.CheckVisibilityEnum.autoDontShow
+                    retVal = False
+                Case Is = TortenixCoreEnums.CheckVisibilityEnum.Show
+                    retVal = True
+                Case Is = TortenixCoreEnums.CheckVisibilityEnum.autoShowIfNotNothing
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.ViewMode_View Then
+                        If Me.Remission Is Nothing Then retVal = False Else retVal = True
+
+                    Else
+                        retVal = True
+                    End If
+                Case Else
+                    retVal = False
+            End Select
+            Return retVal
+        End Get
+    End Property
+
+    Public ReadOnly Property Remission_ToolTip As String
+        Get
+            Dim displayTip As String = Me.UserDefinedToolTip("Remission")
+            If displayTip = "" Then displayTip = ""
+            Return displayTip
+        End Get
+    End Property
+
+    Public ReadOnly Property RemissionAmt_Formatted As String
+        Get
+            Dim displayAmt As String = ""
+            ' A user-defined format replaces this one entirely. The fallback "c" currency
+            ' format follows the current culture, e.g. 1234.5 gives "£1,234.50" under en-GB
+            ' and "$1,234.50" under en-US.
+            If Not Me.UserGetFormattedValue("RemissionAmt", displayAmt) Then displayAmt = String.Format("{0:c}", Me.RemissionAmt)
+            Return displayAmt
+
+        End Get
+
+    End Property
+
+    <VSEditor("tblDLAdjustment", "RemissionAmt")>
+    Public Property RemissionAmt As Decimal
+        Get
+            ' Design mode returns 1 as a sample amount for the currency formatting.
+            If Bootstrapper.IsDesignMode Then Return 1
+            If Me.ItemModel IsNot Nothing Then Return Me.ItemModel.RemissionAmt
+            If Me.LKDLAdjustmentViewModel IsNot Nothing Then
+                Return Me.LKDLAdjustmentViewModel.GetValue(Of Decimal)("RemissionAmt")
+            Else
+                ' Nothing assigned to a Decimal is 0, so with no source the amount reads as
+                ' zero.
+                Return Nothing
+            End If
+
+        End Get
+        Set(ByVal value As Decimal)
+            If Me.ItemModel Is Nothing Then Exit Property
+            Dim origValue As Decimal = Me.ItemModel.RemissionAmt
+            If Me.ChangePropertyValue(Of Decimal)(Me.ItemModel.RemissionAmt, value, "RemissionAmt") Then
+                Me.RaisePropertyChanged("RemissionAmt")
+                ' The formatted text is derived from the amount, so it is refreshed together
+                ' with it.
+                Me.RaisePropertyChanged("RemissionAmt_Formatted")
+
+            End If
+            Me.ItemModel.MarkAsModified()
+            If Me.Attached Then Me.ParentCollection.Modified = True
+            Me.Modified = True
+            Call PropertyModified(Of Decimal)("RemissionAmt", origValue, True)
+        End Set
+    End Property
+
+    Public ReadOnly Property RemissionAmt_Label As String
+        Get
+            Dim displayLabel As String = ""
+            If Not Me.UserGetLabelDsc("RemissionAmt", displayLabel) Then
+                displayLabel = XperiosLanguage.GetLanguageString("RemissionAmt", "Remission Amt")
+            End If
+            Return displayLabel
+        End Get
+    End Property
+
+    Public ReadOnly Property RemissionAmt_Visible As Boolean
+        Get
+            Dim retVal As Boolean
+            Select Case Me.UserCodeCheckVisibility("RemissionAmt")
+                Case Is = TortenixCoreEnums.CheckVisibilityEnum.autoDontShow
+                    retVal = False
+                Case Is = TortenixCoreEnums.CheckVisibilityEnum.Show
+                    retVal = True
+                Case Is = TortenixCoreEnums.CheckVisibilityEnum.autoShowIfNotNothing
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.ViewMode_View Then
+                        ' Zero counts as empty, so a zero remission amount is hidden in view
+                        ' mode.
+                        If Me.RemissionAmt = 0 Then retVal = False Else retVal = True
+
+                    Else
+                        retVal = True
+                    End If
+                Case Else
+                    retVal = False
+            End Select
+            Return retVal
+        End Get
+    End Property
+
+    Public ReadOnly Property RemissionAmt_ToolTip As String
+        Get
+            Dim displayTip As String = Me.UserDefinedToolTip("RemissionAmt")
+            If displayTip = "" Then displayTip = ""
+            Return displayTip
+        End Get
+    End Property
+
+    <VSEditor("tblDLAdjustment", "ServiceType")>
+    Public Property ServiceType As Guid
+        Get
+            If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
+            ' ServiceType is a non-nullable Guid, so Return Nothing below yields Guid.Empty
+            ' rather than Nothing.
+            If Me.ItemModel IsNot Nothing Then Return Me.ItemModel.ServiceType
+            If Me.LKDLAdjustmentViewModel IsNot Nothing Then
+                Return Me.LKDLAdjustmentViewModel.GetValue(Of Guid)("ServiceType")
+            Else
+                Return Nothing
+            End If
+
+        End Get
+        Set(ByVal value As Guid)
+            If Me.ItemModel Is Nothing Then Exit Property
+            Dim origValue As Guid = Me.ItemModel.ServiceType
+            If Me.ChangePropertyValue(Of Guid)(Me.ItemModel.ServiceType, value, "ServiceType") Then
+                Me.RaisePropertyChanged("ServiceType")
+                ' The service type lookup property depends on this value, so it is refreshed
+                ' with it.
+                Me.RaisePropertyChanged("ServiceType_ServiceTypeLK")
+
+            End If
+            ' These steps follow the same rule as the other setters and run even when the
+            ' value is unchanged.
+            Me.ItemModel.MarkAsModified()
+            If Me.Attached Then Me.ParentCollection.Modified = True
+            Me.Modified = True
+            Call PropertyModified(Of Guid)("ServiceType", origValue, True)
+        End Set
+    End Property
+
+    Public ReadOnly Property ServiceType_Label As String
+        Get
+            Dim displayLabel As String = ""
+            If Not Me.UserGetLabelDsc("ServiceType", displayLabel) Then
+                displayLabel = XperiosLanguage.GetLanguageString("ServiceType", "Service Type")
+            End If
+            Return displayLabel
+        End Get
+    End Property
+
+    Public ReadOnly Property ServiceType_Visible As Boolean
+        Get
+            Dim retVal As Boolean
+            Select Case Me.UserCodeCheckVisibility("ServiceType")
+                Case Is = TortenixCoreEnums.CheckVisibilityEnum.autoDontShow
+                    retVal = False
+                Case Is = TortenixCoreEnums.CheckVisibilityEnum.Show
+                    retVal = True
+                Case Is = TortenixCoreEnums.CheckVisibilityEnum.autoShowIfNotNothing
+                    ' A non-nullable Guid has no Nothing state, so auto mode shows this field
+                    ' in every view mode.
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.ViewMode_View Then
+                        retVal = True
+
+                    Else
+                        retVal = True
+                    End If
+                Case Else
+                    retVal = False
+            End Select
+            Return retVal
+        End Get
+    End Property
+
+    Public ReadOnly Property ServiceType_ToolTip As String
+        Get
+            Dim displayTip As String = Me.UserDefinedToolTip("ServiceType")
+            ' When no user tooltip is set, this falls back to the language entry keyed
+            ' "ServiceType_ToolTip", whose default is empty.
+            If displayTip = "" Then displayTip = XperiosLanguage.GetLanguageString("ServiceType_ToolTip", "")
+            Return displayTip
+        End Get
+
+    End Property
+
+    Public ReadOnly Property SiblingDiscount_Formatted As String
+        Get
+            Dim displayAmt As String = ""
+            ' This uses the same rule as the remission amount: a user format first, then
+            ' culture currency, e.g. 20 gives "£20.00" under en-GB.
+            If Not Me.UserGetFormattedValue("SiblingDiscount", displayAmt) Then displayAmt = String.Format("{0:c}", Me.SiblingDiscount)
+            Return displayAmt
+
+        End Get
+
+    End Property
+
+    <VSEditor("tblDLAdjustment", "SiblingDiscount")>
+    Public Property SiblingDiscount As Decimal
+        Get
+            If Bootstrapper.IsDesignMode Then Return 1
+            If Me.ItemModel IsNot Nothing Then Return Me.ItemModel.SiblingDiscount
+            If Me.LKDLAdjustmentViewModel IsNot Nothing Then
+                Return Me.LKDLAdjustmentViewModel.GetValue(Of Decimal)("SiblingDiscount")
+            Else
+                Return Nothing
+            End If
+
+        End Get
+        Set(ByVal value As Decimal)
+            If Me.ItemModel Is Nothing Then Exit Property
+            Dim origValue As Decimal = Me.ItemModel.SiblingDiscount
+            If Me.ChangePropertyValue(Of Decimal)(Me.ItemModel.SiblingDiscount, value, "SiblingDiscount") Then
+                Me.RaisePropertyChanged("SiblingDiscount")
+                ' The formatted text is derived from the discount, so it is refreshed together
+                ' with it.
+                Me.RaisePropertyChanged("SiblingDiscount_Formatted")
+
+            End If
+            Me.ItemModel.MarkAsModified()
+            If Me.Attached Then Me.ParentCollection.Modified = True
+            Me.Modified = True
+            Call PropertyModified(Of Decimal)("SiblingDiscount", origValue, True)
+        End Set
+    End Property
+
+    Public ReadOnly Property SiblingDiscount_Label As String
+        Get
+            Dim displayLabel As String = ""
+            If Not Me.UserGetLabelDsc("SiblingDiscount", displayLabel) Then
+                displayLabel = XperiosLanguage.GetLanguageString("SiblingDiscount", "Sibling Discount")
+            End If
+            Return displayLabel
+        End Get
+    End Property
+
+    Public ReadOnly Property SiblingDiscount_Visible As Boolean
+        Get
+            Dim retVal As Boolean
+            Select Case Me.UserCodeCheckVisibility("SiblingDiscount")
+                Case Is = TortenixCoreEnums.CheckVisibilityEnum.autoDontShow
+                    retVal = False
+                Case Is = TortenixCoreEnums.CheckVisibilityEnum.Show
+                    retVal = True
+                Case Is = TortenixCoreEnums.CheckVisibilityEnum.autoShowIfNotNothing
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.ViewMode_View Then
+                        ' Zero counts as empty, so a zero discount is hidden in view mode.
+                        If Me.SiblingDiscount = 0 Then retVal = False Else retVal = True
+
+                    Else
+                        retVal = True
+                    End If
+                Case Else
+                    retVal = False
+            End Select
+            Return retVal
+        End Get
+    End Property
+
+    Public ReadOnly Property SiblingDiscount_ToolTip As String
+        Get
+            Dim displayTip As String = Me.UserDefinedToolTip("SiblingDiscount")
+            ' When no user tooltip is set, this falls back to the language entry keyed
+            ' "SiblingDiscount_ToolTip".
+            If displayTip = "" Then displayTip = XperiosLanguage.GetLanguageString("SiblingDiscount_ToolTip", "")
+            Return displayTip
+        End Get
+
+    End Property
+
+    Public ReadOnly Property SiblingDiscountType_Formatted As String
+        Get
+            Dim displayReference As String = ""
+            ' A user-defined format for the type takes precedence over the built-in text.
+            If Not Me.UserGetFormattedValue("SiblingDiscountType", displayReference) Then
+                If Me.SiblingDiscountType Is Nothing Then
+                    displayReference = ""
+                Else
+                    Select Case Me.SiblingDiscountType
+                        Case Else
+                            displayReference = ""
+
+                    End Select
+                End If
+
+            End If
+            Return displayReference
+
+        End Get
+
+    End Property
+
+    ''' <summary>
+    ''' MaxLength 1 limits the stored type to a single character.
+    ''' </summary>
+    <VSEditor("tblDLAdjustment", "SiblingDiscountType", MaxLength:=1)>
+    Public Property SiblingDiscountType As String
+        Get
+            If Bootstrapper.IsDesignMode Then Return "(SiblingDiscountType Value)"
+            If Me.ItemModel IsNot Nothing Then Return Me.ItemModel.SiblingDiscountType
+            If Me.LKDLAdjustmentViewModel IsNot Nothing Then
+                Return Me.LKDLAdjustmentViewModel.GetValue(Of String)("SiblingDiscountType")
+            Else
+                Return Nothing
+            End If
+
+        End Get
+        Set(ByVal value As String)
+            ' Nothing is ignored, so the type can be emptied only by assigning "".
+            If value Is Nothing Then Exit Property
+            If Me.ItemModel Is Nothing Then Exit Property
+            Dim origValue As String = Me.ItemModel.SiblingDiscountType
+            If Me.ChangePropertyValue(Of String)(Me.ItemModel.SiblingDiscountType, value, "SiblingDiscountType") Then
+                Me.RaisePropertyChanged("SiblingDiscountType")
+                Me.RaisePropertyChanged("SiblingDiscountType_Formatted")
+
+            End If
+            Me.ItemModel.MarkAsModified()
+            If Me.Attached Then Me.ParentCollection.Modified = True
+            Me.Modified = True
+            Call PropertyModified(Of String)("SiblingDiscountType", origValue, True)
+        End Set
+    End Property
+
+    Public ReadOnly Property SiblingDiscountType_Label As String
+        Get
+            Dim displayLabel As String = ""
+            If Not Me.UserGetLabelDsc("SiblingDiscountType", displayLabel) Then
+                displayLabel = XperiosLanguage.GetLanguageString("SiblingDiscountType", "Sibling Discount Type")
+            End If
+            Return displayLabel
+        End Get
+    End Property
+
+    Public ReadOnly Property SiblingDiscountType_Visible As Boolean
+        Get
+            Dim retVal As Boolean
+            Select Case Me.UserCodeCheckVisibility("SiblingDiscountType")
+                Case Is = TortenixCoreEnums.CheckVisibilityEnum.autoDontShow
+                    retVal = False
+                Case Is = TortenixCoreEnums.CheckVisibilityEnum.Show
+                    retVal = True
+                Case Is = TortenixCoreEnums.CheckVisibilityEnum.autoShowIfNotNothing
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.ViewMode_View Then
+                        ' Nothing and "" compare equal here, so an unset type hides the field
+                        ' just like an empty one.
+                        If Me.SiblingDiscountType = "" Then retVal = False Else retVal = True
+
+                    Else
+                        retVal = True
+                    End If
+                Case Else
+                    retVal = False
+            End Select
+            Return retVal
+        End Get
+    End Property
+
+    Public ReadOnly Property SiblingDiscountType_ToolTip As String
+        Get
+            Dim displayTip As String = Me.UserDefinedToolTip("SiblingDiscountType")
+            ' When no user tooltip is set, this falls back to the language entry keyed
+            ' "SiblingDiscountType_ToolTip".
+            If displayTip = "" Then displayTip = XperiosLanguage.GetLanguageString("SiblingDiscountType_ToolTip", "")
+            Return displayTip
+        End Get
+
+    End Property
+
+    Public ReadOnly Property SiblingDiscountValue_Formatted As String
+        Get
+            Dim displayAmt As String = ""
+            ' No currency format is applied here. The Single is shown with general formatting,
+            ' e.g. 0.5 gives "0.5", using the current culture's decimal separator.
+            If Not Me.UserGetFormattedValue("SiblingDiscountValue", displayAmt) Then displayAmt = String.Format("{0}", Me.SiblingDiscountValue)
+            Return displayAmt
+
+        End Get
+
+    End Property
+
+    <VSEditor("tblDLAdjustment", "SiblingDiscountValue")>
+    Public Property SiblingDiscountValue As Single
+        Get
+            If Bootstrapper.IsDesignMode Then Return 1
+            If Me.ItemModel IsNot Nothing Then Return Me.ItemModel.SiblingDiscountValue
+            If Me.LKDLAdjustmentViewModel IsNot Nothing Then
+                Return Me.LKDLAdjustmentViewModel.GetValue(Of Single)("SiblingDiscountValue")
+            Else
+                ' Nothing assigned to a Single is 0, so with no source the value reads as
+                ' zero.
+                Return Nothing
+            End If
+
+        End Get
+        Set(ByVal value As Single)
+            If Me.ItemModel Is Nothing Then Exit Property
+            Dim origValue As Single = Me.ItemModel.SiblingDiscountValue
+            If Me.ChangePropertyValue(Of Single)(Me.ItemModel.SiblingDiscountValue, value, "SiblingDiscountValue") Then
+                Me.RaisePropertyChanged("SiblingDiscountValue")
+                Me.RaisePropertyChanged("SiblingDiscountValue_Formatted")
+
+            End If
+            Me.ItemModel.MarkAsModified()
+            If Me.Attached Then Me.ParentCollection.Modified = True
+            Me.Modified = True
+            Call PropertyModified(Of Single)("SiblingDiscountValue", origValue, True)
+        End Set
+    End Property
+
+    Public ReadOnly Property SiblingDiscountValue_Label As String
+        Get
+            Dim displayLabel As String = ""
+            If Not Me.UserGetLabelDsc("SiblingDiscountValue", displayLabel) Then
+                displayLabel = XperiosLanguage.GetLanguageString("SiblingDiscountValue", "Sibling Discount Value")
+            End If
+            Return displayLabel
+        End Get
+    End Property
+
+    Public ReadOnly Property SiblingDiscountValue_Visible As Boolean
+        Get
+            Dim retVal As Boolean
+            Select Case Me.UserCodeCheckVisibility("SiblingDiscountValue")
+                Case Is = TortenixCoreEnums.CheckVisibilityEnum.autoDontShow
+                    retVal = False
+                Case Is = TortenixCoreEnums.CheckVisibilityEnum.Show
+                    retVal = True
+                Case Is = TortenixCoreEnums.CheckVisibilityEnum.autoShowIfNotNothing
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.ViewMode_View Then
+                        ' This is an exact comparison with 0. Any nonzero Single, however
+                        ' small, keeps the field visible.
+                        If Me.SiblingDiscountValue = 0 Then retVal = False Else retVal = True
+
+                    Else
+                        retVal = True
+                    End If
+                Case Else
+                    retVal = False
+            End Select
+            Return retVal
+        End Get
+    End Property
+
+    Public ReadOnly Property SiblingDiscountValue_ToolTip As String
+        Get
+            Dim displayTip As String = Me.UserDefinedToolTip("SiblingDiscountValue")
+            If displayTip = "" Then displayTip = ""
+            Return displayTip
+        End Get
+
+    End Property
+
+#End Region
+End Class

@@ -1,0 +1,155 @@
+Partial Public Class DLAdjustmentViewModelCollection
+    Inherits ContactLedgerViewModelCollection
+
+    Async Function GetItemsByAuthorisedByAsync( _
+                        AuthorisedBy As System.Guid, _
+                         Optional ClearList As Boolean = False) As Task(Of Core.ServerModelListReplyContext(Of Models.DLAdjustmentModel))
+
+        Dim ServerReply = Await New DataProxy.DLAdjustmentProxy(Me.UseMaster, False).GetDLAdjustmentModelListByAuthorisedByAsync(AuthorisedBy)
+        Await LoadListAsync(ServerReply, ClearList)
+
+        ' Dependency view models skip lookup loading, so LookupsLoaded keeps its previous
+        ' value.
+        If Me.IsDependancyViewModel = False Then
+            Me.LookupsLoaded = Await LoadLookupsAsync()
+        End If
+
+        Return ServerReply
+    End Function
+
+    Async Function GetItemsByVATCodeAsync( _
+                       VATCode As System.Guid, _
+                        Optional ClearList As Boolean = False) As Task(Of Core.ServerModelListReplyContext(Of Models.DLAdjustmentModel))
+
+        Dim ServerReply = Await New DataProxy.DLAdjustmentProxy(Me.UseMaster, False).GetDLAdjustmentModelListByVATCodeAsync(VATCode)
+        Await LoadListAsync(ServerReply, ClearList)
+
+        If Me.IsDependancyViewModel = False Then
+            Me.LookupsLoaded = Await LoadLookupsAsync()
+        End If
+
+        Return ServerReply
+    End Function
+
+    Private Async Function LoadListAsync(ServerReply As Core.ServerModelListReplyContext(Of Models.DLAdjustmentModel), Optional ClearList As Boolean = True) As Task
+        ' A failed reply leaves the list untouched, and the caller must check the returned
+        ' reply.
+        If ServerReply.Success = True Then
+            ' The public loaders default ClearList to False, so they append unless told to
+            ' clear.
+            If ClearList = True Then Me.VmList.Clear()
+
+            For Each M In ServerReply.ModelList
+                Await New DLAdjustmentViewModel(Me, True, M, Nothing, False).InitialiseDataloadAsync()
+            Next
+            Me.RaisePropertyChanged("VmList")
+            Me.RaisePropertyChanged("VmFilteredList")
+        End If
+
+    End Function
+
+    Async Function LoadDependantListAsync(ItemList As List(Of Models.DLAdjustmentModel)) As Task
+        For Each M In ItemList
+            ' Deleted rows are ignored here. A server model that matches only a deleted row
+            ' gets a new view model rather than reviving that row.
+            Dim A = CType((From C In Me.VmList Where C.ItemModel.ItemRowState <> Models.ModelStateEnum.Deleted _
+                    And C.ItemModel.Document = M.ItemKey).FirstOrDefault, DLAdjustmentViewModel)
+
+            If A Is Nothing Then
+                A = New DLAdjustmentViewModel(Me, True, M, Nothing, False)
+            Else
+                ' An existing match keeps its view model and takes the fresh server model, so
+                ' no duplicate entry is added.
+                A.ItemModel = M
+            End If
+
+            Await A.InitialiseDataloadAsync
+
+            Await A.GetLinkedTablesAsync()
+        Next
+    End Function
+
+    Overrides Async Function UpdateListAsync(Optional ObjectStateAction As Core.DataEnums.ObjectStateActionEnum = Core.DataEnums.ObjectStateActionEnum.Auto) As Task(Of Core.ServerReplyContext)
+        Dim ServerReply As New Core.ServerReplyContext
+
+        For Each VM In Me.VmList 'We must update the statements first
+            If VM.G = Me.ParentStatementG Then
+                ServerReply = Await VM.UpdateVmAsync()
+                If ServerReply.Success = False Then Return ServerReply
+            End If
+
+        Next
+
+        '------------------------------------------------------SEPERATION BETWEEN STATMENT AND ADJUSTMENTS---------------------------------------------------------------
+
+        'CASE OF A VM BEEING DELETED
+
+        Dim DelVms = (From A In Me.FilteredVmList Where A.ItemModel.ItemRowState = Models.ModelStateEnum.Deleted).ToList
+
+        For Each VM1 In DelVms
+            For Each VM In Me.VmList
+                ' Rows with no latest transaction cannot refer to a row being deleted.
+                If VM.LatestTransactionG Is Nothing Then Continue For
+
+                ' Rows whose latest transaction is being deleted are saved before the
+                ' adjustment list. The first failure stops the whole update.
+                If VM1.ItemModel.ItemKey = VM.LatestTransactionG Then
+                    ServerReply = Await VM.UpdateVmAsync()
+                    If ServerReply.Success = False Then Return ServerReply
+                End If
+
+            Next
+        Next
+
+
+        ' CASE OF NON DELETED VM
+
+        For Each VM In Me.FilteredVmList
+
+            'Update other settlements linked to this one
+
+            For Each VmChild In
+                (From C In Me.FilteredVmList Where C.ItemModel.ItemRowState <> Models.ModelStateEnum.Deleted AndAlso
+                        (C.ItemModel.LineKey = VM.ItemModel.ItemKey And C.ItemModel.Reference1 = Models.DLAdjustmentModel.SECONDARY_REF_ASSOCIATED_STATEMENT)).ToList
+
+                ' Each child is a live row flagged as an associated statement whose LineKey is
+                ' this row's ItemKey. The first failed save stops the update.
+                ServerReply = Await VmChild.UpdateVmAsync(ObjectStateAction)
+                If ServerReply.Success = False Then Return ServerReply
+            Next
+
+        Next
+
+
+        'We return a.s.a.p. if the statements fail
+        If ServerReply.Success = False Then Return ServerReply
+
+
+        'if success then we need to update the lines
+        Dim ProxyClass As New DataProxy.DLAdjustmentProxy(, Me.ExternalTransaction)
+
+        ' If any row is Copied, the whole list goes through the dependant save. Otherwise the
+        ' plain list save is used. Both send every row that is not Deleted.
+        If Me.VmList.Where(Function(x) x.ItemModel.ItemRowState = Models.ModelStateEnum.Copied).Any = True Then
+
+            ServerReply = Await ProxyClass.SaveDependantItemListAsync(Me.VmList.Where(Function(x) x.ItemModel.ItemRowState <> Models.ModelStateEnum.Deleted).Select(Function(y) y.ItemModel).ToList)
+            If ServerReply.Success = True Then
+                ' Deleted rows leave memory only after a successful save, so a failed save
+                ' keeps them marked for the next attempt.
+                Me.PurgeVMsOnRowState(Models.ModelStateEnum.Deleted)
+            End If
+        Else
+            ServerReply = Await ProxyClass.SaveItemListAsync(Me.VmList.Where(Function(x) x.ItemModel.ItemRowState <> Models.ModelStateEnum.Deleted).Select(Function(y) y.ItemModel).ToList)
+            If ServerReply.Success = True Then
+                Me.PurgeVMsOnRowState(Models.ModelStateEnum.Deleted)
+            End If
+
+        End If
+
+        Return ServerReply
+
+    End Function
+
+
+
+End Class

@@ -1,0 +1,837 @@
+Imports Tortenix.Core
+Imports Tortenix.Core.ViewModels
+Imports Tortenix.Xperios.DataProxy
+Imports Tortenix.Xperios.Shared.ViewModels
+
+#Region "No Used Code"
+Partial Public Class DLInvoiceLineViewModel
+    Inherits ContactLedgerViewModel
+    ''' <summary>
+    ''' Every detail on this screen follows the same three-part pattern: a value property, a
+    ''' _Label and a _Visible. This label and the other DiscountCode labels pass the override
+    ''' key as a literal string rather than NameOf, so renaming the property does not rename the
+    ''' key and breaks existing user labels.
+    ''' </summary>
+    Public ReadOnly Property DiscountCodeID_NoUsed_Label As String
+        Get
+            Dim language_value As String = ""
+            ' A user-defined label takes precedence. Only when UserGetLabelDsc returns False
+            ' is the text taken from XperiosLanguage under the "NoUsed" key.
+            If UserGetLabelDsc("DiscountCodeID_NoUsed", language_value) = False Then
+                language_value = XperiosLanguage.GetLanguageString("NoUsed", "No Used")
+            End If
+            Return language_value
+        End Get
+    End Property
+    Public ReadOnly Property DiscountCodeID_NoUsed_Visible As Boolean
+        Get
+            ' The visibility rule used by every detail is as follows. An explicit user Hide or
+            ' Show always wins. With NotSet, the value is hidden in ViewMode only when it is
+            ' empty, and shown in every other mode so it can be filled in. Any other enum
+            ' value hides it.
+            Select Case UserCodeCheckVisibility(NameOf(DiscountCodeID_NoUsed))
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
+                    Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
+                    Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.NotSet
+                    Select Case ViewMode
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
+                            ' For this detail, zero counts as empty. It is hidden in ViewMode
+                            ' when DiscountCodeID_NoUsed is 0.
+                            If DiscountCodeID_NoUsed = 0 Then
+                                Return False
+                            Else
+                                Return True
+                            End If
+                        Case Else
+                            Return True
+                    End Select
+                Case Else
+                    Return False
+            End Select
+        End Get
+    End Property
+End Class
+
+Partial Public Class DLInvoiceLineViewModel
+    Inherits ContactLedgerViewModel
+    <VSEditor("tblDiscountCode", "Email", MaxLength:=100)>
+    Public ReadOnly Property DiscountCodeID_Email As String
+        Get
+            ' In design mode a placeholder is returned without touching the lookup.
+            If Bootstrapper.IsDesignMode = True Then Return "(Email Value)"
+            Dim DiscountCodeID_Obj = DiscountCodeID_DiscountCodeLK
+            ' With no discount code loaded, the value is Nothing.
+            If DiscountCodeID_Obj Is Nothing Then Return Nothing
+            Return DiscountCodeID_Obj.Email
+        End Get
+    End Property
+    Public ReadOnly Property DiscountCodeID_Email_Label As String
+        Get
+            Dim language_value As String = ""
+            If UserGetLabelDsc("DiscountCodeID_Email", language_value) = False Then
+                language_value = XperiosLanguage.GetLanguageString("Email", "Email")
+            End If
+            Return language_value
+        End Get
+    End Property
+    Public ReadOnly Property DiscountCodeID_Email_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility(NameOf(DiscountCodeID_Email))
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
+                    Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
+                    Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.NotSet
+                    Select Case ViewMode
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
+                            ' In VB string comparison, Nothing equals "", so a missing
+                            ' discount code and an empty address both hide the field in
+                            ' ViewMode.
+                            If DiscountCodeID_Email = "" Then
+                                Return False
+                            Else
+                                Return True
+                            End If
+                        Case Else
+                            Return True
+                    End Select
+                Case Else
+                    Return False
+            End Select
+        End Get
+    End Property
+End Class
+
+Partial Public Class DLInvoiceLineViewModel
+    Inherits ContactLedgerViewModel
+    <VSEditor("tblDiscountCode", "ServiceType")>
+    Public ReadOnly Property DiscountCodeID_ServiceType As Guid?
+        Get
+            ' In design mode a placeholder Guid is returned before the lookup is read.
+            If Bootstrapper.IsDesignMode = True Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
+            Dim DiscountCodeID_Obj = DiscountCodeID_DiscountCodeLK
+            ' The return type is Guid?, so a missing discount code gives Nothing, which the
+            ' matching _Visible treats as empty.
+            If DiscountCodeID_Obj Is Nothing Then Return Nothing
+            Return DiscountCodeID_Obj.ServiceType
+        End Get
+    End Property
+    Public ReadOnly Property DiscountCodeID_ServiceType_Label As String
+        Get
+            Dim language_value As String = ""
+            If UserGetLabelDsc("DiscountCodeID_ServiceType", language_value) = False Then
+                language_value = XperiosLanguage.GetLanguageString("ServiceType", "Service Type")
+            End If
+            Return language_value
+        End Get
+    End Property
+    Public ReadOnly Property DiscountCodeID_ServiceType_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility(NameOf(DiscountCodeID_ServiceType))
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
+                    Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
+                    Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.NotSet
+                    Select Case ViewMode
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
+                            ' For nullable Guid details, only Nothing counts as empty. Any
+                            ' assigned Guid is shown.
+                            If DiscountCodeID_ServiceType Is Nothing Then
+                                Return False
+                            Else
+                                Return True
+                            End If
+                        Case Else
+                            Return True
+                    End Select
+                Case Else
+                    Return False
+            End Select
+        End Get
+    End Property
+End Class
+
+Partial Public Class DLInvoiceLineViewModel
+    Inherits ContactLedgerViewModel
+    <VSEditor("tblDiscountCode", "ActivitySection")>
+    Public ReadOnly Property DiscountCodeID_ActivitySection As Guid?
+        Get
+            If Bootstrapper.IsDesignMode = True Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
+            Dim DiscountCodeID_Obj = DiscountCodeID_DiscountCodeLK
+            If DiscountCodeID_Obj Is Nothing Then Return Nothing
+            Return DiscountCodeID_Obj.ActivitySection
+        End Get
+    End Property
+    Public ReadOnly Property DiscountCodeID_ActivitySection_Label As String
+        Get
+            Dim language_value As String = ""
+            If UserGetLabelDsc("DiscountCodeID_ActivitySection", language_value) = False Then
+                language_value = XperiosLanguage.GetLanguageString("ActivitySection", "Activity Section")
+            End If
+            Return language_value
+        End Get
+    End Property
+    Public ReadOnly Property DiscountCodeID_ActivitySection_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility(NameOf(DiscountCodeID_ActivitySection))
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
+                    Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
+                    Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.NotSet
+                    Select Case ViewMode
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
+                            ' For this detail too, only Nothing counts as empty.
+                            If DiscountCodeID_ActivitySection Is Nothing Then
+                                Return False
+                            Else
+                                Return True
+                            End If
+                        Case Else
+                            Return True
+                    End Select
+                Case Else
+                    Return False
+            End Select
+        End Get
+    End Property
+End Class
+
+Partial Public Class DLInvoiceLineViewModel
+    Inherits ContactLedgerViewModel
+    <VSEditor("tblDiscountCode", "ActivityLevel")>
+    Public ReadOnly Property DiscountCodeID_ActivityLevel As Guid?
+        Get
+            If Bootstrapper.IsDesignMode = True Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
+            Dim DiscountCodeID_Obj = DiscountCodeID_DiscountCodeLK
+            If DiscountCodeID_Obj Is Nothing Then Return Nothing
+            Return DiscountCodeID_Obj.ActivityLevel
+        End Get
+    End Property
+    Public ReadOnly Property DiscountCodeID_ActivityLevel_Label As String
+        Get
+            Dim language_value As String = ""
+            If UserGetLabelDsc("DiscountCodeID_ActivityLevel", language_value) = False Then
+                language_value = XperiosLanguage.GetLanguageString("ActivityLevel", "Activity Level")
+            End If
+            Return language_value
+        End Get
+    End Property
+    Public ReadOnly Property DiscountCodeID_ActivityLevel_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility(NameOf(DiscountCodeID_ActivityLevel))
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
+                    Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
+                    Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.NotSet
+                    Select Case ViewMode
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
+                            ' For this detail too, only Nothing counts as empty.
+                            If DiscountCodeID_ActivityLevel Is Nothing Then
+                                Return False
+                            Else
+                                Return True
+                            End If
+                        Case Else
+                            Return True
+                    End Select
+                Case Else
+                    Return False
+            End Select
+        End Get
+    End Property
+End Class
+
+Partial Public Class DLInvoiceLineViewModel
+    Inherits ContactLedgerViewModel
+    <VSEditor("tblDiscountCode", "Audition")>
+    Public ReadOnly Property DiscountCodeID_Audition As Guid?
+        Get
+            If Bootstrapper.IsDesignMode = True Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
+            Dim DiscountCodeID_Obj = DiscountCodeID_DiscountCodeLK
+            If DiscountCodeID_Obj Is Nothing Then Return Nothing
+            Return DiscountCodeID_Obj.Audition
+        End Get
+    End Property
+    Public ReadOnly Property DiscountCodeID_Audition_Label As String
+        Get
+            Dim language_value As String = ""
+            If UserGetLabelDsc("DiscountCodeID_Audition", language_value) = False Then
+                language_value = XperiosLanguage.GetLanguageString("Audition", "Audition")
+            End If
+            Return language_value
+        End Get
+    End Property
+    Public ReadOnly Property DiscountCodeID_Audition_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility(NameOf(DiscountCodeID_Audition))
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
+                    Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
+                    Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.NotSet
+                    Select Case ViewMode
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
+                            ' For this detail too, only Nothing counts as empty.
+                            If DiscountCodeID_Audition Is Nothing Then
+                                Return False
+                            Else
+                                Return True
+                            End If
+                        Case Else
+                            Return True
+                    End Select
+                Case Else
+                    Return False
+            End Select
+        End Get
+    End Property
+End Class
+
+Partial Public Class DLInvoiceLineViewModel
+    Inherits ContactLedgerViewModel
+    <VSEditor("tblDiscountCode", "ExamSession")>
+    Public ReadOnly Property DiscountCodeID_ExamSession As Guid?
+        Get
+            If Bootstrapper.IsDesignMode = True Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
+            Dim DiscountCodeID_Obj = DiscountCodeID_DiscountCodeLK
+            If DiscountCodeID_Obj Is Nothing Then Return Nothing
+            Return DiscountCodeID_Obj.ExamSession
+        End Get
+    End Property
+    Public ReadOnly Property DiscountCodeID_ExamSession_Label As String
+        Get
+            Dim language_value As String = ""
+            If UserGetLabelDsc("DiscountCodeID_ExamSession", language_value) = False Then
+                language_value = XperiosLanguage.GetLanguageString("ExamSession", "Exam Session")
+            End If
+            Return language_value
+        End Get
+    End Property
+    Public ReadOnly Property DiscountCodeID_ExamSession_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility(NameOf(DiscountCodeID_ExamSession))
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
+                    Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
+                    Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.NotSet
+                    Select Case ViewMode
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
+                            ' For this detail too, only Nothing counts as empty.
+                            If DiscountCodeID_ExamSession Is Nothing Then
+                                Return False
+                            Else
+                                Return True
+                            End If
+                        Case Else
+                            Return True
+                    End Select
+                Case Else
+                    Return False
+            End Select
+        End Get
+    End Property
+End Class
+
+Partial Public Class DLInvoiceLineViewModel
+    Inherits ContactLedgerViewModel
+    <VSEditor("tblDiscountCode", "EventID")>
+    Public ReadOnly Property DiscountCodeID_EventID As Guid?
+        Get
+            If Bootstrapper.IsDesignMode = True Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
+            Dim DiscountCodeID_Obj = DiscountCodeID_DiscountCodeLK
+            If DiscountCodeID_Obj Is Nothing Then Return Nothing
+            Return DiscountCodeID_Obj.EventID
+        End Get
+    End Property
+    Public ReadOnly Property DiscountCodeID_EventID_Label As String
+        Get
+            Dim language_value As String = ""
+            If UserGetLabelDsc("DiscountCodeID_EventID", language_value) = False Then
+                language_value = XperiosLanguage.GetLanguageString("EventID", "Event ID")
+            End If
+            Return language_value
+        End Get
+    End Property
+    Public ReadOnly Property DiscountCodeID_EventID_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility(NameOf(DiscountCodeID_EventID))
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
+                    Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
+                    Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.NotSet
+                    Select Case ViewMode
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
+                            ' For this detail too, only Nothing counts as empty.
+                            If DiscountCodeID_EventID Is Nothing Then
+                                Return False
+                            Else
+                                Return True
+                            End If
+                        Case Else
+                            Return True
+                    End Select
+                Case Else
+                    Return False
+            End Select
+        End Get
+    End Property
+End Class
+
+Partial Public Class DLInvoiceLineViewModel
+    Inherits ContactLedgerViewModel
+    <VSEditor("tblDiscountCode", "Archive")>
+    Public ReadOnly Property DiscountCodeID_Archive As Boolean
+        Get
+            If Bootstrapper.IsDesignMode = True Then Return False
+            Dim DiscountCodeID_Obj = DiscountCodeID_DiscountCodeLK
+            ' The return type is Boolean, so Nothing converts to False. A missing discount
+            ' code reads the same as a discount code that is not archived.
+            If DiscountCodeID_Obj Is Nothing Then Return Nothing
+            Return DiscountCodeID_Obj.Archive
+        End Get
+    End Property
+    Public ReadOnly Property DiscountCodeID_Archive_Label As String
+        Get
+            Dim language_value As String = ""
+            If UserGetLabelDsc("DiscountCodeID_Archive", language_value) = False Then
+                language_value = XperiosLanguage.GetLanguageString("Archive", "Archive")
+            End If
+            Return language_value
+        End Get
+    End Property
+    Public ReadOnly Property DiscountCodeID_Archive_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility(NameOf(DiscountCodeID_Archive))
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
+                    Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
+                    Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.NotSet
+                    ' A Boolean has no empty state, so with NotSet the flag is shown in every
+                    ' view mode. Only a user Hide hides it.
+                    Select Case ViewMode
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
+                            Return True
+                        Case Else
+                            Return True
+                    End Select
+                Case Else
+                    Return False
+            End Select
+        End Get
+    End Property
+End Class
+#End Region
+
+#Region "2. SubsidyTransLineID"
+Partial Public Class DLInvoiceLineViewModel
+    ''' <summary>
+    ''' This is the cached lookup of the linked subsidy line. It is kept in step with
+    ''' SubsidyTransLineID: the cache is reloaded whenever it is empty or its ID differs from
+    ''' the current one.
+    ''' </summary>
+    Public Property SubsidyTransLineID_DLInvoiceLineLK As LKDLInvoiceLineViewModel
+        Get
+            ' With no linked line, the cache is cleared, so every SubsidyTransLineID_ detail
+            ' falls back to its type's default.
+            If SubsidyTransLineID Is Nothing Then
+                m_SubsidyTransLineID_DLInvoiceLineLK = Nothing
+            Else
+                ' The comparison runs only when SubsidyTransLineID has a value, so the <>
+                ' operator here always yields True or False.
+                If m_SubsidyTransLineID_DLInvoiceLineLK Is Nothing OrElse m_SubsidyTransLineID_DLInvoiceLineLK.ID <> SubsidyTransLineID Then
+                    ' The load runs on a task that is not awaited. This getter returns the
+                    ' cache as it stands at this moment, which can be Nothing or the
+                    ' previously linked line. The loaded line becomes visible on a later read.
+                    System.Threading.Tasks.Task.Run(Async Function() As Task
+                                                        Dim LK_DLInvoiceLinesCollection = Await RuntimeData.GetLKDLInvoiceLines(False)
+                                                        ' The shared runtime lookup list is checked first,
+                                                        ' so a line already held there needs no database
+                                                        ' call.
+                                                        If LK_DLInvoiceLinesCollection.ContainsKey(SubsidyTransLineID) = True Then
+                                                            m_SubsidyTransLineID_DLInvoiceLineLK = LK_DLInvoiceLinesCollection(SubsidyTransLineID)
+                                                            Return
+                                                        End If
+
+                                                        ' This database read is the fallback. If it fails,
+                                                        ' the cache stays as it was and the next read tries
+                                                        ' again, because the IDs still differ.
+                                                        Dim rtnDLInvoiceLine = Await DLInvoiceLineProxy.Dao.GetAsync(m_Connection, Me.SubsidyTransLineID)
+                                                        If rtnDLInvoiceLine.Success Then
+                                                            ' The wrapper is built and assigned only after a
+                                                            ' successful read.
+                                                            m_SubsidyTransLineID_DLInvoiceLineLK = New LKDLInvoiceLineViewModel(Me, NameOf(SubsidyTransLineID_DLInvoiceLineLK))
+                                                            m_SubsidyTransLineID_DLInvoiceLineLK.Data = rtnDLInvoiceLine.Data
+                                                        End If
+                                                    End Function)
+                End If
+            End If
+            Return m_SubsidyTransLineID_DLInvoiceLineLK
+        End Get
+        Set(ByVal value As LKDLInvoiceLineViewModel)
+            ' The value is stored before the ID is compared. Assigning Nothing clears only the
+            ' cache and leaves SubsidyTransLineID as it is, so the next get reloads the same
+            ' line from the ID.
+            m_SubsidyTransLineID_DLInvoiceLineLK = value
+            If m_SubsidyTransLineID_DLInvoiceLineLK IsNot Nothing Then
+                ' With a nullable ID, <> against Nothing yields Nothing, which If treats as
+                ' False. The Is Nothing test makes sure a first assignment still copies the ID
+                ' and raises the modified flag.
+                If SubsidyTransLineID <> m_SubsidyTransLineID_DLInvoiceLineLK.ID OrElse SubsidyTransLineID Is Nothing Then
+                    SubsidyTransLineID = m_SubsidyTransLineID_DLInvoiceLineLK.ID
+                    ' When the line is attached, the change is flagged on ParentCollection
+                    ' rather than on the line itself. If the ID is unchanged, no flag is set.
+                    If Me.Attached = True Then
+                        ParentCollection.Modified = True
+                    Else
+                        Me.Modified = True
+                    End If
+                End If
+            End If
+        End Set
+    End Property
+    Public ReadOnly Property SubsidyTransLineID_DisplayName As String
+        Get
+            ' In design mode a placeholder text is returned without touching the lookup.
+            If Bootstrapper.IsDesignMode = True Then Return "(DisplayName)"
+            Dim DLInvoiceLineID_Obj = SubsidyTransLineID_DLInvoiceLineLK
+            If DLInvoiceLineID_Obj Is Nothing Then Return Nothing
+            ' DirectCast throws InvalidCastException at run time if the lookup object is not
+            ' an LKLedgerTransactionViewModel.
+            Return DirectCast(DLInvoiceLineID_Obj, LKLedgerTransactionViewModel).DisplayName
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Unlike the discount-code details, the subsidy-line details below use NameOf for their
+    ''' label, format and visibility keys, so a property rename carries the key with it.
+    ''' </summary>
+    <VSEditor("tblDLInvoiceLine", "TransID")>
+    Public ReadOnly Property SubsidyTransLineID_TransID As Guid
+        Get
+            If Bootstrapper.IsDesignMode = True Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
+            Dim DLInvoiceLineID_Obj = SubsidyTransLineID_DLInvoiceLineLK
+            ' The return type is a non-nullable Guid, so Nothing converts to Guid.Empty. A
+            ' missing line does not show up as an empty value here.
+            If DLInvoiceLineID_Obj Is Nothing Then Return Nothing
+            Return DLInvoiceLineID_Obj.TransID
+        End Get
+    End Property
+    Public ReadOnly Property SubsidyTransLineID_TransID_Label As String
+        Get
+            Dim language_value As String = ""
+            ' A user label keyed by this property's name takes precedence. Otherwise the text
+            ' comes from XperiosLanguage under "TransID".
+            If UserGetLabelDsc(NameOf(SubsidyTransLineID_TransID), language_value) = False Then
+                language_value = XperiosLanguage.GetLanguageString("TransID", "Trans ID")
+            End If
+            Return language_value
+        End Get
+    End Property
+    Public ReadOnly Property SubsidyTransLineID_TransID_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility(NameOf(SubsidyTransLineID_TransID))
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
+                    Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
+                    Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.NotSet
+                    ' Guid.Empty is never treated as empty here, so with NotSet TransID is
+                    ' shown in every view mode, even when no line is linked.
+                    Select Case ViewMode
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
+                            Return True
+                        Case Else
+                            Return True
+                    End Select
+                Case Else
+                    Return False
+            End Select
+        End Get
+    End Property
+
+    <VSEditor("tblDLInvoiceLine", "TransLineNo")>
+    Public ReadOnly Property SubsidyTransLineID_TransLineNo As Integer
+        Get
+            If Bootstrapper.IsDesignMode = True Then Return 1
+            Dim DLInvoiceLineID_Obj = SubsidyTransLineID_DLInvoiceLineLK
+            ' The return type is Integer, so a missing line reads as 0. That is the same value
+            ' that hides the field in ViewMode below.
+            If DLInvoiceLineID_Obj Is Nothing Then Return Nothing
+            Return DLInvoiceLineID_Obj.TransLineNo
+        End Get
+    End Property
+    Public ReadOnly Property SubsidyTransLineID_TransLineNo_Label As String
+        Get
+            Dim language_value As String = ""
+            If UserGetLabelDsc(NameOf(SubsidyTransLineID_TransLineNo), language_value) = False Then
+                language_value = XperiosLanguage.GetLanguageString("TransLineNo", "Trans Line No")
+            End If
+            Return language_value
+        End Get
+    End Property
+    Public ReadOnly Property SubsidyTransLineID_TransLineNo_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility(NameOf(SubsidyTransLineID_TransLineNo))
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
+                    Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
+                    Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.NotSet
+                    Select Case ViewMode
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
+                            ' A line number of 0 counts as empty, whether it comes from the
+                            ' line or from a missing line.
+                            If SubsidyTransLineID_TransLineNo = 0 Then
+                                Return False
+                            Else
+                                Return True
+                            End If
+                        Case Else
+                            Return True
+                    End Select
+                Case Else
+                    Return False
+            End Select
+        End Get
+    End Property
+
+    <VSEditor("tblDLInvoiceLine", "VATCode")>
+    Public ReadOnly Property SubsidyTransLineID_VATCode As Guid
+        Get
+            If Bootstrapper.IsDesignMode = True Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
+            Dim DLInvoiceLineID_Obj = SubsidyTransLineID_DLInvoiceLineLK
+            If DLInvoiceLineID_Obj Is Nothing Then Return Nothing
+            ' A missing line yields Guid.Empty through the Nothing conversion above.
+            Return DLInvoiceLineID_Obj.VATCode
+        End Get
+    End Property
+    Public ReadOnly Property SubsidyTransLineID_VATCode_Label As String
+        Get
+            Dim language_value As String = ""
+            If UserGetLabelDsc(NameOf(SubsidyTransLineID_VATCode), language_value) = False Then
+                language_value = XperiosLanguage.GetLanguageString("VATCode", "VATCode")
+            End If
+            Return language_value
+        End Get
+    End Property
+    Public ReadOnly Property SubsidyTransLineID_VATCode_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility(NameOf(SubsidyTransLineID_VATCode))
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
+                    Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
+                    Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.NotSet
+                    ' As with TransID, with NotSet VATCode is shown in every view mode.
+                    Select Case ViewMode
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
+                            Return True
+                        Case Else
+                            Return True
+                    End Select
+                Case Else
+                    Return False
+            End Select
+        End Get
+    End Property
+
+    <VSEditor("tblDLInvoiceLine", "VATRate")>
+    Public ReadOnly Property SubsidyTransLineID_VATRate As Single
+        Get
+            If Bootstrapper.IsDesignMode = True Then Return 1
+            Dim DLInvoiceLineID_Obj = SubsidyTransLineID_DLInvoiceLineLK
+            ' The return type is Single, so a missing line reads as 0.
+            If DLInvoiceLineID_Obj Is Nothing Then Return Nothing
+            Return DLInvoiceLineID_Obj.VATRate
+        End Get
+    End Property
+    Public ReadOnly Property SubsidyTransLineID_VATRate_Formatted As String
+        Get
+            Dim value_formatted As String = ""
+            ' A user-defined format takes precedence. The fallback is the plain Single text
+            ' with no format specifier, for example 0.21 becomes "0.21".
+            If UserGetFormattedValue(NameOf(SubsidyTransLineID_VATRate), value_formatted) = False Then
+                value_formatted = $"{SubsidyTransLineID_VATRate}"
+            End If
+            Return value_formatted
+        End Get
+    End Property
+    Public ReadOnly Property SubsidyTransLineID_VATRate_Label As String
+        Get
+            Dim language_value As String = ""
+            If UserGetLabelDsc(NameOf(SubsidyTransLineID_VATRate), language_value) = False Then
+                language_value = XperiosLanguage.GetLanguageString("VATRate", "VATRate")
+            End If
+            Return language_value
+        End Get
+    End Property
+    Public ReadOnly Property SubsidyTransLineID_VATRate_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility(NameOf(SubsidyTransLineID_VATRate))
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
+                    Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
+                    Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.NotSet
+                    Select Case ViewMode
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
+                            ' A rate of exactly 0.0 counts as empty in ViewMode, so a zero
+                            ' rate and a missing line both hide the field.
+                            If SubsidyTransLineID_VATRate = 0.0 Then
+                                Return False
+                            Else
+                                Return True
+                            End If
+                        Case Else
+                            Return True
+                    End Select
+                Case Else
+                    Return False
+            End Select
+        End Get
+    End Property
+
+    <VSEditor("tblDLInvoiceLine", "Cost")>
+    Public ReadOnly Property SubsidyTransLineID_Cost As Decimal
+        Get
+            If Bootstrapper.IsDesignMode = True Then Return 1
+            Dim DLInvoiceLineID_Obj = SubsidyTransLineID_DLInvoiceLineLK
+            ' The return type is Decimal, so a missing line reads as 0.
+            If DLInvoiceLineID_Obj Is Nothing Then Return Nothing
+            Return DLInvoiceLineID_Obj.Cost
+        End Get
+    End Property
+    Public ReadOnly Property SubsidyTransLineID_Cost_Formatted As String
+        Get
+            Dim value_formatted As String = ""
+            ' A user-defined format takes precedence. The fallback :c uses the current
+            ' culture's currency format, for example 12.5 becomes "$12.50" under en-US.
+            ' Because of the fallback, the design-mode value 1 shows as "$1.00" there.
+            If UserGetFormattedValue(NameOf(SubsidyTransLineID_Cost), value_formatted) = False Then
+                value_formatted = $"{SubsidyTransLineID_Cost:c}"
+            End If
+            Return value_formatted
+        End Get
+    End Property
+    Public ReadOnly Property SubsidyTransLineID_Cost_Label As String
+        Get
+            Dim language_value As String = ""
+            If UserGetLabelDsc(NameOf(SubsidyTransLineID_Cost), language_value) = False Then
+                language_value = XperiosLanguage.GetLanguageString("Cost", "Cost")
+            End If
+            Return language_value
+        End Get
+    End Property
+    Public ReadOnly Property SubsidyTransLineID_Cost_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility(NameOf(SubsidyTransLineID_Cost))
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
+                    Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
+                    Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.NotSet
+                    Select Case ViewMode
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
+                            ' A cost of 0 counts as empty in ViewMode, so a free line and a
+                            ' missing line both hide the field.
+                            If SubsidyTransLineID_Cost = 0 Then
+                                Return False
+                            Else
+                                Return True
+                            End If
+                        Case Else
+                            Return True
+                    End Select
+                Case Else
+                    Return False
+            End Select
+        End Get
+    End Property
+
+    <VSEditor("tblDLInvoiceLine", "Subsidy")>
+    Public ReadOnly Property SubsidyTransLineID_Subsidy As Guid?
+        Get
+            If Bootstrapper.IsDesignMode = True Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
+            Dim DLInvoiceLineID_Obj = SubsidyTransLineID_DLInvoiceLineLK
+            If DLInvoiceLineID_Obj Is Nothing Then Return Nothing
+            ' The return type is Guid?, so a missing line gives Nothing, which the matching
+            ' _Visible treats as empty.
+            Return DLInvoiceLineID_Obj.Subsidy
+        End Get
+    End Property
+    Public ReadOnly Property SubsidyTransLineID_Subsidy_Label As String
+        Get
+            Dim language_value As String = ""
+            If UserGetLabelDsc(NameOf(SubsidyTransLineID_Subsidy), language_value) = False Then
+                language_value = XperiosLanguage.GetLanguageString("Subsidy", "Subsidy")
+            End If
+            Return language_value
+        End Get
+    End Property
+    Public ReadOnly Property SubsidyTransLineID_Subsidy_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility(NameOf(SubsidyTransLineID_Subsidy))
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
+                    Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
+                    Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.NotSet
+                    Select Case ViewMode
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
+                            ' Only Nothing counts as empty. Any assigned Guid is shown.
+                            If SubsidyTransLineID_Subsidy Is Nothing Then
+                                Return False
+                            Else
+                                Return True
+                            End If
+                        Case Else
+                            Return True
+                    End Select
+                Case Else
+                    Return False
+            End Select
+        End Get
+    End Property
+
+    <VSEditor("tblDLInvoiceLine", "SubsidyAmt")>
+    Public ReadOnly Property SubsidyTransLineID_SubsidyAmt As Decimal
+        Get
+            If Bootstrapper.IsDesignMode = True Then Return 1
+            Dim DLInvoiceLineID_Obj = SubsidyTransLineID_DLInvoiceLineLK
+            If DLInvoiceLineID_Obj Is Nothing Then Return Nothing
+            ' The return type is Decimal, so a missing line reads as 0. Its formatted text
+            ' then falls back to the currency form of zero.
+            Return DLInvoiceLineID_Obj.SubsidyAmt
+        End Get
+    End Property
+    Public ReadOnly Property SubsidyTransLineID_SubsidyAmt_Formatted As String
+        Get
+            Dim value_formatted As String = ""
+            ' A user-defined format takes precedence. Otherwise the amount is formatted with
+            ' :c in the current culture, the same as Cost.
+            If UserGetFormattedValue(NameOf(SubsidyTransLineID_SubsidyAmt), value_formatted) = False Then
+                value_formatted = $"{SubsidyTransLineID_SubsidyAmt:c}"
+            End If
+            Return value_formatted
+        End Get
+    End Property
+    Public ReadOnly Property SubsidyTransLineID_SubsidyAmt_Label As String
+        Get
+            Dim language_value As String = ""
+            If UserGetLabelDsc(NameOf(SubsidyTransLineID_SubsidyAmt), language_value) = False Then
+                language_value = XperiosLanguage.GetLanguageString("SubsidyAmt", "Subsidy Amt")
+            End If
+            Return language_value
+        End Get
+    End Property
+End Class
+
+#End Region

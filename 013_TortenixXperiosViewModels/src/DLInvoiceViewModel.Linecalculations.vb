@@ -1,0 +1,355 @@
+Imports Tortenix.Xperios.ClassExtensions
+Imports Tortenix.Xperios.Core
+Imports Tortenix.Xperios.Core.ClientSystemMessageContext
+Imports Tortenix.Xperios.Core.ServerSystemMessageContext
+Imports Tortenix.Xperios.DataProxy
+Imports Tortenix.Xperios.Models
+Imports Tortenix.Xperios.Models.DLInvoiceLineStorageModel
+
+Partial Public Class DLInvoiceLineViewModel
+
+#Region "Properties"
+
+    Private ReadOnly Sibling_As_Line As Boolean
+
+#End Region '/Properties
+
+#Region "Calculations"
+
+
+    ''' <summary>
+    ''' Returns the amount a stage is applied to, which is Cost less every deduction that comes
+    ''' before that stage in the configured order. For example, in the first order with Cost
+    ''' 100, DiscountCodeAmt 10 and SubsidyAmt 20, the sibling discount stage works on 70. The
+    ''' Select branches define the order, not the enum names.
+    ''' </summary>
+    Private Function CalculationRunningAmount(ByVal CalculationStage As XperiosEnums.CalculationStageEnum) As Decimal
+
+        ' Each stage reads the deductions already stored, so the Calculate routines must run
+        ' in the configured order. Otherwise a stage subtracts stale earlier amounts.
+        Select Case CurrentConfiguration.CalculationOrder
+            Case XperiosConfigurationModel.CalculationOrderEnum.CostAdjustmentAttendance_Adjustment_Subsidy_SiblingDiscount_MultiActivityDiscount_RemissionAmt_Bursary1_Bursary_DiscountCodeAmt
+                Select Case CalculationStage
+                    Case XperiosEnums.CalculationStageEnum.DiscountCode
+                        Return Cost
+
+                    Case XperiosEnums.CalculationStageEnum.Subsidy
+                        Return Cost - DiscountCodeAmt
+
+                    Case XperiosEnums.CalculationStageEnum.SiblingDiscount
+                        Return Cost - DiscountCodeAmt - SubsidyAmt
+
+                    Case XperiosEnums.CalculationStageEnum.MultiDiscount
+                        Return Cost - DiscountCodeAmt - SubsidyAmt - SiblingDiscount
+
+                    Case XperiosEnums.CalculationStageEnum.Remission
+                        Return Cost - DiscountCodeAmt - SubsidyAmt - SiblingDiscount - MultiDiscount
+
+                    Case XperiosEnums.CalculationStageEnum.ScholarshipBursary
+                        Return Cost - DiscountCodeAmt - SubsidyAmt - SiblingDiscount - MultiDiscount - RemissionAmt
+
+                    Case XperiosEnums.CalculationStageEnum.SpecialBursary
+                        Return Cost - DiscountCodeAmt - SubsidyAmt - SiblingDiscount - MultiDiscount - RemissionAmt - Bursary1Amt
+
+                    Case XperiosEnums.CalculationStageEnum.DiscretionaryBursary
+                        Return Cost - DiscountCodeAmt - SubsidyAmt - SiblingDiscount - MultiDiscount - RemissionAmt - Bursary1Amt - Bursary2Amt
+
+                    Case XperiosEnums.CalculationStageEnum.VAT
+                        ' Discount is the last deduction before VAT in every order.
+                        Return Cost - DiscountCodeAmt - SubsidyAmt - SiblingDiscount - MultiDiscount - RemissionAmt - Bursary1Amt - Bursary2Amt - Discount
+
+                End Select
+
+            Case XperiosConfigurationModel.CalculationOrderEnum.CostAdjustmentAttendance_DiscountCodeAmt_Subsidy_Remission_Bursary1_Bursary2_SiblingDiscount_MultiActivityDiscount
+                Select Case CalculationStage
+                    Case XperiosEnums.CalculationStageEnum.DiscountCode
+                        Return Cost
+
+                    Case XperiosEnums.CalculationStageEnum.Subsidy
+                        Return Cost - DiscountCodeAmt
+
+                    Case XperiosEnums.CalculationStageEnum.Remission
+                        Return Cost - DiscountCodeAmt - SubsidyAmt
+
+                    Case XperiosEnums.CalculationStageEnum.ScholarshipBursary
+                        Return Cost - DiscountCodeAmt - SubsidyAmt - RemissionAmt
+
+                    Case XperiosEnums.CalculationStageEnum.SpecialBursary
+                        Return Cost - DiscountCodeAmt - SubsidyAmt - RemissionAmt - Bursary1Amt
+
+                    Case XperiosEnums.CalculationStageEnum.SiblingDiscount
+                        Return Cost - DiscountCodeAmt - SubsidyAmt - RemissionAmt - Bursary1Amt - Bursary2Amt
+
+                    Case XperiosEnums.CalculationStageEnum.MultiDiscount
+                        Return Cost - DiscountCodeAmt - SubsidyAmt - RemissionAmt - Bursary1Amt - Bursary2Amt - SiblingDiscount
+
+                    Case XperiosEnums.CalculationStageEnum.DiscretionaryBursary
+                        Return Cost - DiscountCodeAmt - SubsidyAmt - RemissionAmt - Bursary1Amt - Bursary2Amt - SiblingDiscount - MultiDiscount
+
+                    Case XperiosEnums.CalculationStageEnum.VAT
+                        Return Cost - DiscountCodeAmt - SubsidyAmt - RemissionAmt - Bursary1Amt - Bursary2Amt - SiblingDiscount - MultiDiscount - Discount
+
+                End Select
+
+            ' In this order the subsidy is taken after the sibling and multi-activity
+            ' discounts, not second.
+            Case XperiosConfigurationModel.CalculationOrderEnum.CostAdjustmentAttendance_DiscountCodeAmt_Remission_Bursary1_Subsidy_Bursary2_SiblingDiscount_MultiActivityDiscount
+                Select Case CalculationStage
+                    Case XperiosEnums.CalculationStageEnum.DiscountCode
+                        Return Cost
+
+                    Case XperiosEnums.CalculationStageEnum.Remission
+                        Return Cost - DiscountCodeAmt
+
+                    Case XperiosEnums.CalculationStageEnum.ScholarshipBursary
+                        Return Cost - DiscountCodeAmt - RemissionAmt
+
+                    Case XperiosEnums.CalculationStageEnum.SpecialBursary
+                        Return Cost - DiscountCodeAmt - RemissionAmt - Bursary1Amt
+
+                    Case XperiosEnums.CalculationStageEnum.SiblingDiscount
+                        Return Cost - DiscountCodeAmt - RemissionAmt - Bursary1Amt - Bursary2Amt
+
+                    Case XperiosEnums.CalculationStageEnum.MultiDiscount
+                        Return Cost - DiscountCodeAmt - RemissionAmt - Bursary1Amt - Bursary2Amt - SiblingDiscount
+
+                    Case XperiosEnums.CalculationStageEnum.Subsidy
+                        Return Cost - DiscountCodeAmt - RemissionAmt - Bursary1Amt - Bursary2Amt - SiblingDiscount - MultiDiscount
+
+                    Case XperiosEnums.CalculationStageEnum.DiscretionaryBursary
+                        Return Cost - DiscountCodeAmt - RemissionAmt - Bursary1Amt - Bursary2Amt - SiblingDiscount - MultiDiscount - SubsidyAmt
+
+                    Case XperiosEnums.CalculationStageEnum.VAT
+                        Return Cost - DiscountCodeAmt - RemissionAmt - Bursary1Amt - Bursary2Amt - SiblingDiscount - MultiDiscount - SubsidyAmt - Discount
+
+                    Case Else
+                        Return Nothing
+
+                End Select
+
+        End Select
+
+        ' Reached by an unrecognised order or stage. Nothing becomes 0 for a Decimal result,
+        ' so any fixed deduction capped against the running amount drops to 0.
+        Return Nothing
+
+    End Function
+
+    Private Sub CalculateMultiActivityDiscount()
+
+        ' Only "P" and "V" are handled, and any other type leaves MultiDiscount at its
+        ' previous value. A fixed value larger than the running amount is cut to it, so 15
+        ' against 12 gives 12.
+        Select Case MultiDiscountType
+            Case "P"
+                MultiDiscount = CalculationRunningAmount(XperiosEnums.CalculationStageEnum.MultiDiscount).Percent(MultiDiscountValue, 2)
+
+            Case "V"
+                MultiDiscount = CDec(MultiDiscountValue)
+                If MultiDiscount > CalculationRunningAmount(XperiosEnums.CalculationStageEnum.MultiDiscount) Then
+                    MultiDiscount = CalculationRunningAmount(XperiosEnums.CalculationStageEnum.MultiDiscount)
+
+                End If
+
+        End Select
+
+    End Sub
+
+    Private Sub CalculateSubsidy()
+
+        ' With no subsidy, SubsidyAmt keeps whatever it already held.
+        If Not Subsidy Is Nothing Then
+            Select Case UseAs
+                Case UseAsEnum.DLCreditAdjustmentEntry, UseAsEnum.DLDebitAdjustmentEntry
+                    If Subsidy_SubsidyType = "V" Then
+                        'Do Nothing because in an adjustment entry the subsidy value is already in the cost
+                        Return
+
+                    End If
+
+                Case Else
+
+            End Select
+
+            ' Every type other than "V" is treated as a percentage of the running amount.
+            Select Case Subsidy_SubsidyType
+                Case "V"
+                    SubsidyAmt = Subsidy_SubsidyValue
+
+                Case Else
+                    SubsidyAmt = CalculationRunningAmount(XperiosEnums.CalculationStageEnum.Subsidy).Percent(Subsidy_SubsidyValue, 2)
+
+
+            End Select
+
+            ' The cap applies to fixed and percentage subsidies alike, so the subsidy never
+            ' exceeds the amount it is taken from.
+            If SubsidyAmt > CalculationRunningAmount(XperiosEnums.CalculationStageEnum.Subsidy) Then
+                SubsidyAmt = CalculationRunningAmount(XperiosEnums.CalculationStageEnum.Subsidy)
+
+            End If
+
+        End If
+
+    End Sub
+
+    Private Sub CalculateSiblingDiscount()
+
+        If ApplySiblingDiscount Then
+            Select Case UseAs
+                ' Only credit adjustments take the type and value from the parent line. Debit
+                ' adjustments fall through to the configuration.
+                Case UseAsEnum.DLCreditAdjustmentEntry
+                    Select Case ParentDLInvoiceLineViewModel.SiblingDiscountType
+                        Case "N"
+                            SiblingDiscount = 0
+
+                        ' Percentage sibling discounts are not capped; only fixed values are.
+                        Case "P"
+                            SiblingDiscount = CalculationRunningAmount(XperiosEnums.CalculationStageEnum.SiblingDiscount).Percent(ParentDLInvoiceLineViewModel.SiblingDiscountValue, 2)
+
+                        Case "V"
+                            SiblingDiscount = ParentDLInvoiceLineViewModel.SiblingDiscountValue
+
+                            If SiblingDiscount > CalculationRunningAmount(XperiosEnums.CalculationStageEnum.SiblingDiscount) Then
+                                SiblingDiscount = CalculationRunningAmount(XperiosEnums.CalculationStageEnum.SiblingDiscount)
+
+                            End If
+
+                    End Select
+
+                Case Else
+                    Select Case CurrentConfiguration.SiblingDiscountType
+                        Case "N"
+                            SiblingDiscount = 0
+
+                        Case "P"
+                            SiblingDiscount = CalculationRunningAmount(XperiosEnums.CalculationStageEnum.SiblingDiscount).Percent(CurrentConfiguration.SiblingDiscount, 2)
+
+                        Case "V"
+                            SiblingDiscount = CurrentConfiguration.SiblingDiscount
+                            If SiblingDiscount > CalculationRunningAmount(XperiosEnums.CalculationStageEnum.SiblingDiscount) Then
+                                SiblingDiscount = CalculationRunningAmount(XperiosEnums.CalculationStageEnum.SiblingDiscount)
+
+                            End If
+
+                    End Select
+
+            End Select
+
+        Else
+            SiblingDiscount = 0
+
+        End If
+
+        ' Visibility depends on ApplySiblingDiscount, so the view is told to re-read it after
+        ' every calculation.
+        RaisePropertyChanged(NameOf(SiblingDiscount_Visible))
+
+    End Sub
+
+    Private Sub CalculateRemission()
+
+        If Remission_RemissionLK Is Nothing Then
+            RemissionAmt = 0
+            Exit Sub
+
+        End If
+
+        Select Case Remission_RemissionLK.RemissionType
+            Case "V"
+                ' On adjustment entries a fixed remission is not recalculated, and
+                ' RemissionAmt keeps its previous value.
+                If UseAs <> UseAsEnum.DLCreditAdjustmentEntry AndAlso UseAs <> UseAsEnum.DLDebitAdjustmentEntry Then
+                    RemissionAmt = Remission_RemissionLK.RemissionValue
+                    If RemissionAmt > CalculationRunningAmount(XperiosEnums.CalculationStageEnum.Remission) Then
+                        RemissionAmt = CalculationRunningAmount(XperiosEnums.CalculationStageEnum.Remission)
+
+                    End If
+
+                End If
+
+            ' Any type other than "V" is a percentage, and it is not capped.
+            Case Else
+                RemissionAmt = CalculationRunningAmount(XperiosEnums.CalculationStageEnum.Remission).Percent(Remission_RemissionLK.RemissionValue, 2)
+
+        End Select
+
+    End Sub
+
+    Private Sub CalculateDiscountCode()
+
+        If DiscountCodeID Is Nothing Then
+            DiscountCodeAmt = 0
+            Exit Sub
+
+        End If
+
+        ' The lookup must be loaded whenever DiscountCodeID is set, because it is read without
+        ' a check.
+        Select Case DiscountCodeID_DiscountCodeLK.DiscountCodeType
+            Case "V"
+                DiscountCodeAmt = DiscountCodeID_DiscountCodeLK.DiscountCodeValue
+
+                ' Capping at Cost is the same as capping at the running amount, because the
+                ' discount code stage starts from Cost in every order.
+                If DiscountCodeAmt > Cost Then
+                    DiscountCodeAmt = Cost
+
+                End If
+
+            Case Else
+                DiscountCodeAmt = CalculationRunningAmount(XperiosEnums.CalculationStageEnum.DiscountCode).Percent(DiscountCodeID_DiscountCodeLK.DiscountCodeValue, 2)
+
+        End Select
+
+    End Sub
+
+    Private Sub CalculateVAT()
+
+        ' GoodsValue is set even when VAT is off, so it always holds the amount after all
+        ' deductions.
+        GoodsValue = CalculationRunningAmount(XperiosEnums.CalculationStageEnum.VAT)
+        If CurrentConfiguration.UseVAT Then
+            VATValue = GoodsValue.Percent(VATRate, 2)
+
+        Else
+            VATValue = 0
+
+        End If
+
+    End Sub
+
+#End Region '/Calculations
+
+    ''' <summary>
+    ''' Callers cannot await this Async Sub. The list is created before the fetch, so a second
+    ''' call while loading does nothing, and readers may see the list empty until the reply
+    ''' arrives.
+    ''' </summary>
+    Private Async Sub PopulateLists()
+        If LKActivityRateChargeModelList Is Nothing Then
+            LKActivityRateChargeModelList = New List(Of LKActivityRateChargeModel)
+
+            Using ARChargeProxy As New ActivityRateChargeProxy
+                Dim ARChargeReply As ServerLKModelListReplyContext(Of LKActivityRateChargeModel) = Await ARChargeProxy.ActivityRateChargeLookupByActivityRateAsync(ActivityRateID)
+                ' On failure the list stays empty but is not Nothing, so later calls will not
+                ' retry the fetch.
+                If Not ARChargeReply.Success Then
+                    DisplayErrorMessage("Get Charges", ARChargeReply.ErrorContext, True, Nothing)
+
+                Else
+                    For Each ARCLine In ARChargeReply.ModelList
+                        LKActivityRateChargeModelList.Add(ARCLine)
+
+                    Next
+
+                End If
+
+            End Using
+
+        End If
+
+    End Sub
+
+End Class

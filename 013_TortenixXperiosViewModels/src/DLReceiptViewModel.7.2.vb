@@ -1,0 +1,142 @@
+Imports Tortenix.Core
+Imports Tortenix.Core.ViewModels
+Imports Tortenix.Xperios.DataProxy
+Imports Tortenix.Xperios.Models
+
+Partial Public Class DLReceiptViewModel
+    Inherits ContactLedgerViewModel
+
+
+    Public Overrides Async Function GetAsync(ByVal id As Guid, Optional ByVal includeDependants As Integer = 0) As Task(Of ServerReplyContext)
+
+        Me.IncludeDependantsMask = includeDependants
+        If Await UpdateRequiredAsync() Then
+            If Me.ParentCollection Is Nothing Then
+                ' Lookups load only when the item has no ParentCollection.
+                Me.LookupsLoaded = Await LoadLookupsAsync()
+            End If
+
+            BeforeGetItem()
+
+            Dim result = Await (New DLReceiptProxy(UseMaster, False)).GetDLReceiptAsync(id)
+
+
+            If result.Success Then
+                ' A successful call that returns no model is reported as not found, with its
+                ' result information cleared.
+                If result.Model Is Nothing Then
+                    result.ResultInformation = ""
+                    result.Success = False        ' Ensure that Success is set to False when the item isn't found.
+                    result.ErrorContext = New ErrorContext($"DLReceipt with ID {id} not found", "", "")
+                    Return result.ToServerReplyContext()
+                End If
+                Me.ItemModel = result.Model
+
+                Await Me.LoadLinkedTablesAsync()
+                Await Me.AfterGetItemAsync()
+                ' Cleared last, after the linked tables and AfterGetItemAsync have run, so the
+                ' freshly loaded item starts unmodified.
+                Me.Modified = False
+            End If
+            Return result.ToServerReplyContext()
+        End If
+
+        ' When no update is required, nothing is fetched and a new empty reply is returned.
+        Return New ServerReplyContext
+
+    End Function
+
+    Public Overrides Async Function UpdateCoreAsync() As Task(Of ServerReplyContext)
+
+
+        Dim serverReplyContext = Await Me.BeforeUpdateUserCodeAsync()
+        If serverReplyContext.Success Then
+
+            Dim proxy As New DLReceiptProxy(UseMaster, False)
+            serverReplyContext = Await proxy.UpdateDLReceiptAsync(ItemModel)
+            If serverReplyContext.Success Then
+
+                serverReplyContext = Await Me.AfterUpdateUserCodeAsync()
+                If serverReplyContext.Success Then
+                    Me.Modified = False
+                    ' Runs only after the save and the after-update hook both succeed, and
+                    ' after Modified is cleared; its outcome does not change the reply
+                    ' returned.
+                    Await Me.UpdateLKDataAsync(proxy)
+                End If
+            End If
+
+        End If
+        Return serverReplyContext
+    End Function
+
+    Private Async Function UpdateLKDataAsync(ByVal proxy As DLReceiptProxy) As Task
+        ' Added or modified receipts send a full copy and deleted ones send only TransID. A
+        ' receipt in neither state sends nothing.
+        If ItemModel.WasAddedOrModified() Then
+
+            Dim syncModel = New DLReceiptModel With {
+                .TransID = Me.TransID,
+                .TransNo = Me.TransNo,
+                .TransDate = Me.TransDate,
+                .TransValue = Me.TransValue,
+                .ReceiptType = Me.ReceiptType.Value,
+                .Status = Me.Status,
+                .Narrative = Me.Narrative,
+                .ChequeNo = Me.ChequeNo,
+                .Debtor = Me.Debtor,
+                .InvoiceTransID = Me.InvoiceTransID,
+                .CardTransaction = Me.CardTransaction,
+                .PaySlipNo = Me.PaySlipNo,
+                .PaySlipDate = Me.PaySlipDate,
+                .AcademicYear = Me.AcademicYear
+            }
+
+            Await proxy.UpdateDLReceiptToSyncAsync(True, syncModel)
+
+        ElseIf ItemModel.WasDeleted() Then
+            Await proxy.DeleteDLReceiptToSyncAsync(True, Me.TransID)
+        End If
+    End Function
+
+    Protected Overrides Async Function AfterUpdateUserCodeAsync() As Task(Of ServerReplyContext)
+        Dim serverReplyContext = Await Task.FromResult(New ServerReplyContext)
+
+        Return serverReplyContext
+    End Function
+
+    Public Overrides Async Function GetCardTransaction_CardTransactionLKAsync() As Task
+        ' Refetches only when nothing is cached or the cached ID differs from the current
+        ' CardTransaction.
+        If Me.m_CardTransaction_CardTransactionLK Is Nothing OrElse Me.m_CardTransaction_CardTransactionLK.ID <> Me.CardTransaction Then
+            Dim item = Await (New CardTransactionProxy(UseMaster, False)).CardTransactionLookupItemAsync(Me.CardTransaction.Value)
+            If Not item.Success Then
+                ' On failure the cached lookup stays unchanged, so the next call tries again.
+                BaseViewModel.DisplayErrorMessage("Lookup CardTransaction", item.ErrorContext, Nothing)
+            Else
+                m_CardTransaction_CardTransactionLK = New LKCardTransactionViewModel With {
+                    .LKCardTransactionModel = item.Model
+                }
+                ' Both names are raised because the display name comes from the same lookup.
+                RaisePropertyChanged("CardTransaction_CardTransactionLK")
+                RaisePropertyChanged("CardTransaction_DisplayName")
+                LookupPopulated("CardTransaction_CardTransactionLK")
+            End If
+        End If
+    End Function
+
+    Protected Overrides Async Function PostDeleteSaveCoreAsync() As Task(Of ServerReplyContext)
+        Dim serverReplyContext = Await Task.FromResult(New ServerReplyContext)
+
+        Return serverReplyContext
+    End Function
+
+    Protected Overrides Async Function LoadLookupsAsync() As Task(Of Boolean)
+        Await MyBase.LoadLookupsAsync()
+        Me.LookupsLoaded = True
+
+        Return True
+    End Function
+
+
+End Class

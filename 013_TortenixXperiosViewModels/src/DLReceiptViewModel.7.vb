@@ -1,0 +1,104 @@
+Imports Tortenix.Xperios.Core
+Imports Tortenix.Xperios.DataProxy
+Imports Tortenix.Xperios.Models
+
+Partial Public Class DLReceiptViewModel
+    Inherits ContactLedgerViewModel
+
+    ''' <summary>
+    ''' Delegates to the base load only while no item is held; once ItemModel is set, it returns
+    ''' a default reply without reloading.
+    ''' </summary>
+    Public Overloads Async Function GetItemAsync(id As Integer) As Task(Of ServerReplyContext)
+        If ItemModel Is Nothing Then Return Await MyBase.GetItemAsync(0)
+
+        Return New ServerReplyContext
+    End Function
+
+    Public Overloads Async Function UpdateRequiredAsync() As Task(Of ServerReplyContext)
+        IncludeDependantsMask = DependantsMaskEnum.INCLUDE_LKDATA
+
+        ' A False result from the base check means no reload is needed, so ItemModel stays as
+        ' it is.
+        If Await MyBase.UpdateRequiredAsync() = False Then Return New ServerReplyContext()
+
+        ' Lookups are loaded here only when the receipt has no ParentCollection.
+        If Me.ParentCollection Is Nothing Then
+            Me.LookupsLoaded = Await Me.LoadLookupsAsync()
+        End If
+
+        BeforeGetItem()
+        Dim lookupReply = Await New DLReceiptProxy(Me.UseMaster, False).GetDLReceiptModelAsync(Me.ItemId)
+        If lookupReply.Success Then
+
+            ' A successful call with no model becomes a failure. It returns before ItemModel
+            ' is replaced, so the previous model stays.
+            If lookupReply.Model Is Nothing Then
+                lookupReply.ResultInformation = ""
+                lookupReply.Success = False
+                lookupReply.ErrorContext = New ErrorContext($"DLReceipt with ID {ItemId} not found", "", "")
+                Return lookupReply.ToServerReplyContext()
+            Else
+                Me.ItemModel = lookupReply.Model
+            End If
+            ' This reply is not checked, so the result reflects only the receipt fetch.
+            Dim replyContext As ServerReplyContext = Await LoadLinkedTablesAsync()
+
+            Await Me.AfterGetItemAsync()
+            Me.Modified = False
+        End If
+        Return lookupReply.ToServerReplyContext()
+    End Function
+
+    Public Overridable Overloads Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
+
+        Return Await Task.FromResult(New ServerReplyContext())
+    End Function
+
+    Public Overridable Overloads Async Function EnsureLookupsAruLoadedAsync() As Task(Of ServerReplyContext)
+
+        Return Await Task.FromResult(New ServerReplyContext())
+    End Function
+
+    ''' <summary>
+    ''' Each step runs only if the previous one succeeded. A failure returns that step's reply
+    ''' and leaves Modified unchanged.
+    ''' </summary>
+    Public Overloads Async Function BeforeUpdateUserCodeAsync() As Task(Of ServerReplyContext)
+        Dim replyCtx As ServerReplyContext = Await MyBase.BeforeUpdateUserCodeAsync()
+
+        If replyCtx.Success Then
+            Dim dlReceiptProxy As DLReceiptProxy = New DLReceiptProxy(UseMaster, False)
+            replyCtx = Await dlReceiptProxy.UpdateDLReceiptModelAsync(Me.ItemModel)
+
+            If replyCtx.Success Then
+                replyCtx = Await Me.AfterUpdateUserCodeAsync()
+
+                If replyCtx.Success Then
+                    Modified = False
+
+                    Await UpdateLKDataAsync(dlReceiptProxy)
+                End If
+            End If
+        End If
+        Return replyCtx
+    End Function
+
+    Public Overloads Async Function LoadLookupsAsync() As Task(Of Boolean)
+        Await LoadLookupDataAsync()
+        Me.LookupsLoaded = True
+        Return True
+    End Function
+
+    Public Async Function EnsureLoadedAsync() As Task(Of ServerReplyContext)
+        Return Await EnsureItemLoadedAsync()
+    End Function
+
+    Public Async Function EnsureCardTransactionLoadedAsync() As Task
+        Await EnsureCardTransaction_CardTransactionLKLoadedAsync()
+    End Function
+
+    Public Async Function EnsureDebtorLoadedAsync() As Task
+        Await EnsureDebtor_DebtorLKLoadedAsync()
+    End Function
+End Class

@@ -1,0 +1,227 @@
+Imports Tortenix.Xperios.Core
+Imports Tortenix.Xperios.Models
+Imports Tortenix.Xperios.DataProxy
+
+Partial Public Class DLRefundViewModel
+    Inherits ContactLedgerViewModel
+
+#Region " Toolbar Methods "
+
+    Public Overrides Function ShowToolBarTool(ToolBarItemKey As String) As Boolean?
+        Select Case UseAs
+            Case UseAsEnum.DLRefundAuthorise
+                Select Case ToolBarItemKey
+                    Case "Authorise"
+                        'Only display if Identity is present e.g. Card Transaction refund
+                        Dim HasIdentity As Boolean = False
+                        ' Authorise appears only when the linked invoice has a card transaction
+                        ' with a positive value and a non-empty reference. With no linked invoice
+                        ' or no card collection, the tool stays hidden.
+                        If LinkedDLInvoiceViewModel?.CardTransactionViewModelCollection IsNot Nothing Then
+                            For Each CardTransViewModel As CardTransactionViewModel In LinkedDLInvoiceViewModel.CardTransactionViewModelCollection.VmList
+                                If CardTransViewModel.TransValue > 0 AndAlso Not CardTransViewModel.CardTransRef = "" Then
+                                    HasIdentity = True
+                                    Exit For
+                                End If
+                            Next
+                        End If
+                        Return HasIdentity
+                    Case Else
+                        ' Every other tool, and every other UseAs mode, is always shown.
+                        Return True
+                End Select
+            Case Else
+                Return True
+        End Select
+    End Function
+
+#End Region
+
+#Region " Form Loading "
+
+    Public Overrides Function UserGetLabelDsc(ByVal PropertyName As String, ByRef FormattedValue As String) As Boolean
+        Select Case PropertyName
+            Case Is = "TransDate"
+                FormattedValue = XperiosLanguage.GetLanguageString("Date_Label", "Date")
+                Return True
+            Case Is = "CreatedBy"
+                FormattedValue = XperiosLanguage.GetLanguageString("RequestedBy", "Requested By")
+                Return True
+            Case Is = "Narrative"
+                FormattedValue = XperiosLanguage.GetLanguageString("Narrative", "Narrative")
+                Return True
+            Case Else
+                ' Other property names get no label from here and return False.
+                Return False
+        End Select
+    End Function
+
+    Public Overrides Async Function LoadLookupsAsync() As Task(Of Boolean)
+        Await MyBase.LoadLookupsAsync()
+        LookupsLoaded = True
+        Return True
+    End Function
+
+    Public Overrides Async Function LoadAsync() As Task(Of ServerReplyContext)
+        Return Await EnsureItemLoadedAsync()
+    End Function
+
+#End Region
+
+#Region " CRUD "
+
+    Public Overrides Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
+        ' This only fetches when nothing is loaded yet. Otherwise it returns an empty reply
+        ' without reloading.
+        If ItemModel Is Nothing Then
+            Return Await GetItemAsync(0)
+        End If
+        'Already loaded
+        Return New ServerReplyContext
+    End Function
+
+    Public Overrides Async Function GetItemAsync(ID As Integer, IncludeDependantsMask As Integer) As Task(Of ServerReplyContext)
+        ' The mask is stored before anything else because LoadLinkedTablesAsync reads
+        ' Me.IncludeDependantsMask rather than the parameter.
+        Me.IncludeDependantsMask = IncludeDependantsMask
+        ' If no update is required, an empty reply is returned and the current ItemModel is kept.
+        If Not Await UpdateRequiredAsync() Then
+            Return New ServerReplyContext
+        End If
+        'Load Lookups if not part of a collection
+        If ParentCollection Is Nothing Then
+            LookupsLoaded = Await LoadLookupsAsync()
+        End If
+        BeforeGetItem()
+        Dim rc = Await New DLRefundProxy(UseMaster, False).GetDLRefundModelAsync(ID, Me.IncludeDependantsMask)
+        If rc.Success Then
+            ' A successful call with no model is turned into a failure, so callers never get
+            ' success with ItemModel unset.
+            If rc.Model Is Nothing Then
+                rc.ResultInformation = ""
+                rc.Success = False
+                rc.ErrorContext = New ErrorContext(String.Format("DLRefund with ID {0} not found", ID), "", "")
+                Return rc.ToServerReplyContext()
+            End If
+            ItemModel = rc.Model
+            Await LoadLinkedTablesAsync()
+            Await AfterGetItemAsync()
+            ' This is cleared only after the linked tables and the after-load hook have run, so
+            ' any changes they make do not leave the record flagged as modified.
+            Modified = False
+        End If
+        'Done
+        Return rc.ToServerReplyContext()
+    End Function
+
+    Public Overrides Async Function UpdateAsync() As Task(Of ServerReplyContext)
+        Dim rc = Await BeforeUpdateUserCodeAsync()
+        If rc.Success Then
+            Dim Proxy As New DLRefundProxy(UseMaster, False)
+            rc = Await Proxy.UpdateDLRefundModelAsync(ItemModel)
+            If rc.Success Then
+                rc = Await AfterUpdateUserCodeAsync()
+                If rc.Success Then
+                    ' Modified is cleared, and the linked data is updated through the same proxy,
+                    ' only when the save and the after-update hook both succeed.
+                    Modified = False
+                    Await UpdateLKDataAsync(Proxy)
+                End If
+            End If
+        End If
+        'Done
+        Return rc
+    End Function
+
+#End Region
+
+#Region " Toolbar Commands and Status "
+
+    Private Sub RejectRefund()
+        AuthorisedBy = XperiosViewModel.CurrentUserModel.UserID
+        AuthorisedDate = DateTime.Now
+        Status = "R"
+        If CommonTaskViewModel IsNot Nothing Then
+            CommonTaskViewModel.Visible = False
+            CommonTaskViewModel.ParentCollection.RaisePropertyChanged("TaskList")
+            CommonTaskViewModel.ParentCollection.RaisePropertyChanged("CollectionVisible")
+            ' The task count drops by exactly one, and only when a task is attached.
+            XperiosViewModel.DatabaseManagerViewModel.AlterTaskCount(CommonTaskViewModel.ParentCollection, -1)
+        End If
+        ' The form closes whether or not a task was attached.
+        CloseAction.Invoke()
+    End Sub
+
+    Private Async Function AuthoriseRefundAsync() As Task(Of ServerReplyContext)
+        'Update Object
+        AuthorisedBy = XperiosViewModel.CurrentUserModel.UserID
+        AuthorisedDate = DateTime.Now
+        Status = "C"
+        'Send Email to Ledger User
+        Await SendRefundIssuedEmailAsync(ItemModel.DLInvoiceID, ItemModel.TransValue, "")
+        'Done
+        Return New ServerReplyContext
+    End Function
+
+    Private Async Function SendRefundIssuedEmailAsync(TransID As Guid, RefundAmount As Decimal, Last4Digits As String) As Task(Of ServerReplyContext)
+        If ContactLedgerModel IsNot Nothing Then
+            'Create Email Context ViewModel
+            Dim EmailContext As New EmailContextViewModel
+            'Add New
+            EmailContext = Await Xperios.XperiosViewModel.ModalManagerViewModel.AddNew(EmailContext,)
+            ' If the email dialog is cancelled, nothing is sent and a plain reply is still
+            ' returned.
+            If EmailContext.ExitStatus <> ExitStatusEnum.Cancel Then
+                'Set Email recipient details from Ledger User if Known
+                Dim LedgerUserModel = Await XperiosViewModel.CoreManagerViewModel.GetUserModelAsync(ContactLedgerModel.UserID,, False)
+                ' If the ledger user is not found, the recipient fields keep whatever the dialog
+                ' left in them.
+                If LedgerUserModel IsNot Nothing Then
+                    With EmailContext
+                        .ToName = LedgerUserModel.FullName
+                        .ToEmailAddress = LedgerUserModel.EmailAddress
+                        .ToUserID = LedgerUserModel.UserID
+                    End With
+                End If
+                'Set the Email Context data
+                With EmailContext
+                    .EmailTemplateName = "RefundIssued"
+                    .FromContactTypes = XperiosType.EmailMonitorContactTypes.NoSend
+                    .AddDataObject("TransID", TransID)
+                    .AddDataObject("RefundAmount", RefundAmount)
+                    .AddDataObject("Last4Digits", Last4Digits)
+                    .AddDataObject("XperiosSettings", XperiosViewModel.CurrentProductSettingsModel)
+                End With
+                'Send the Email
+                Dim ewrc = Await XperiosViewModel.CoreManagerViewModel.SendEmailAsync(EmailContext)
+                If Not ewrc.Success Then
+                    ' A failed send is passed back to the caller unchanged.
+                    Return ewrc
+                End If
+            End If
+        End If
+        'Done
+        Return New ServerReplyContext
+    End Function
+
+#End Region
+
+#Region " Child Collection Management "
+
+#End Region
+
+#Region " Linked Table Management "
+
+    Public Overrides Async Function LoadLinkedTablesAsync() As Task(Of ServerReplyContext)
+        'Refund Lines
+        If (IncludeDependantsMask And 1) <> 0 Then
+            Await DLRefundLineViewModelCollection.LoadDependantListAsync(ItemModel.DLRefundLineModels)
+            DLRefundLineViewModelCollection.RefreshCollectionList(DataEnums.SetCurrentRecordEnum.Current)
+        End If
+        'Done
+        Return Await Task.FromResult(New ServerReplyContext)
+    End Function
+
+#End Region
+
+End Class

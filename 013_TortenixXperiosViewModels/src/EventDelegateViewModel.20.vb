@@ -1,0 +1,3 @@
+Partial Public Class EventDelegateViewModel
+
+End Class

@@ -1,0 +1,49 @@
+Imports System.Data.Common
+Imports Tortenix.Core
+Imports Tortenix.Core.Services
+Imports Tortenix.Xperios.DataProxy
+Imports Tortenix.Xperios.DataProxy.EventDelegate
+Imports Tortenix.Xperios.Models
+Imports Tortenix.Xperios.Models.EventDelegate
+Imports Zendevio.Models
+Imports Zendevio.ViewModels
+
+Public Class EventDelegateViewModel
+    Inherits PupilActivityViewModel
+
+#Region "Journal Handlings"
+
+    ''' <summary>
+    ''' Async Sub, so callers cannot await it and loading completes after the call returns.
+    ''' </summary>
+    Private Async Sub EnsurePupilLookupLoaded()
+        Await EnsurePupilID_PupilLKLoadedAsync()
+    End Sub
+
+    Private Async Sub LoadRelatedInvoices()
+        Dim _sr = Await LoadLookupDLInvoiceAsync()
+        ' Runs only after the invoice lookup finishes; with no related invoices the current
+        ' ledger view becomes Nothing.
+        ParentCollection.ContactLedgerViewModelCollection.CurrentListViewModel = RelatedInvoices.FirstOrDefault
+    End Sub
+
+    Private Async Sub LoadPupilActivity()
+        Dim _sr = Await GetPupilActivityAsync()
+    End Sub
+
+    Private Async Sub LoadEventEvidence()
+        Dim _sr = Await LoadLookupEventEvidenceAsync()
+    End Sub
+
+    Private Async Sub LoadJournal()
+        ' The journal belongs to the booker if set, otherwise the debtor, otherwise the pupil.
+        Await ProcessLoadJournalAsync(If(Booker, If(Debtor, PupilID)).Value)
+    End Sub
+
+    Private Async Sub EnsureBookerLookupLoaded()
+        Await EnsureBooker_ContactLKLoadedAsync()
+    End Sub
+
+#End Region
+
+End Class

@@ -1,0 +1,112 @@
+Imports Tortenix.Xperios.DataProxy
+Imports Tortenix.Xperios.Models
+Imports Tortenix.Core
+Imports Zendevio.ViewModels
+Imports Tortenix.Core.DataAccess
+Imports Microsoft.SqlServer.Management.SqlParser.Parser
+Imports Tortenix.Xperios.Shared.DataProxy
+
+Partial Public Class ExamSessionApplicantViewModel
+    Inherits PupilActivityViewModel
+
+#Region "Methods"
+
+    Public Overridable Async Function LoadAsync() As Task(Of Core.ServerReplyContext)
+        If Me.ItemModel Is Nothing Then
+            Dim ctx As Core.ServerReplyContext = Await Me.EnsureItemLoadedAsync()
+            If ctx.Success = False Then
+                DisplayErrorMessage("LoadAsync Exam Session Applicant", ctx.ErrorContext, Nothing)
+            Else
+                Await Me.ParentCollection.LoadLookupsAsync()
+                Me.RaisePropertyChanged("AdditionalInformationXML_Formatted")
+            End If
+            Return ctx
+        End If
+
+        Return New Core.ServerReplyContext
+    End Function
+
+    Public Overridable Async Function AfterUpdateUserCodeAsync() As Task(Of Core.ServerReplyContext)
+        Return Await Task.FromResult(New Core.ServerReplyContext)
+    End Function
+
+    Public Overridable Async Function EnsureItemLoadedAsync() As Task(Of Core.ServerReplyContext)
+        If Me.ItemModel Is Nothing Then
+            ' Mask 0 fetches the record by its own id.
+            Return Await Me.GetItemAsync(0)
+        End If
+
+        Return New Core.ServerReplyContext
+    End Function
+
+    Public Overridable Async Function GetItemAsync(dependantsMask As Integer) As Task(Of Core.ServerReplyContext)
+        Return Await Me.GetItemAsync(Me.ExamSessionApplicant, dependantsMask)
+    End Function
+
+    Public Overridable Async Function GetItemAsync(id As Integer, dependantsMask As Integer) As Task(Of Core.ServerReplyContext)
+        Me.IncludeDependantsMask = dependantsMask
+
+        ' The mask is stored even when the fetch is skipped here.
+        If Not Await Me.UpdateRequiredAsync() Then Return New Core.ServerReplyContext
+
+        ' Without a parent collection this view model loads its own lookups.
+        If Me.ParentCollection Is Nothing Then
+            Me.LookupsLoaded = Await Me.LoadLookupsAsync()
+        End If
+
+        Me.BeforeGetItem()
+
+        Dim ctx = Await New ExamSessionApplicantProxy(Me.UseMaster, False).GetExamSessionApplicantAsync(id)
+
+        If ctx.Success Then
+            ' A successful call with no model is turned into a failure with a not-found
+            ' message, so callers only need to check Success.
+            If ctx.Model Is Nothing Then
+                ctx.ResultInformation = ""
+                ctx.Success = False
+                ctx.ErrorContext = New Core.ErrorContext(String.Format("ExamSessionApplicant with ID {0} not found", id), "", "")
+                Return ctx.ToServerReplyContext()
+            End If
+
+            Me.ItemModel = ctx.Model
+            Await Me.LoadLinkedTablesAsync()
+            Await Me.AfterGetItemAsync()
+            ' Modified is cleared only after the linked tables and AfterGetItemAsync have run,
+            ' so changes those steps make are not counted as edits.
+            Me.Modified = False
+        End If
+
+        Return ctx.ToServerReplyContext()
+    End Function
+
+    Public Overridable Async Function AfterGetItemAsync() As Task(Of Core.ServerReplyContext)
+        Return Await Task.FromResult(New Core.ServerReplyContext)
+    End Function
+
+    Public Overridable Async Function BeforeUpdateUserCodeAsync() As Task(Of Core.ServerReplyContext)
+        Return Await Task.FromResult(New Core.ServerReplyContext)
+    End Function
+
+    Public Overridable Async Function UpdateAsync() As Task(Of Core.ServerReplyContext)
+        Dim ctx As Core.ServerReplyContext = Await Me.BeforeUpdateUserCodeAsync()
+        ' A failing before hook stops the save before any proxy call.
+        If ctx.Success = False Then Return ctx
+
+        Dim proxy As New ExamSessionApplicantProxy(Me.UseMaster, False)
+        ctx = Await proxy.UpdateExamSessionApplicantAsync(Me.ItemModel)
+        If ctx.Success = False Then Return ctx
+
+        ctx = Await Me.AfterUpdateUserCodeAsync()
+        If ctx.Success = False Then Return ctx
+
+        ' Reached only when the before hook, the save and the after hook all succeed; on any
+        ' failure the record stays modified and the linked data is not updated.
+        Me.Modified = False
+        Await Me.UpdateLKDataAsync(proxy)
+
+        Return ctx
+    End Function
+
+#End Region
+
+End Class

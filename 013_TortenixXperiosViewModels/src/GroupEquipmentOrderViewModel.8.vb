@@ -1,0 +1,43 @@
+Imports Tortenix.Xperios.Client
+Imports Tortenix.Xperios.Core
+Imports Tortenix.Xperios.DataProxy
+Imports Tortenix.Xperios.Models
+Imports VelneNor.SDK
+
+Partial Public Class GroupEquipmentOrderViewModel
+    Inherits ListModifyItemBaseViewModel
+
+
+
+
+#Region "Server Operations"
+
+    Public Overrides Async Function GetItemAsync(Optional ByVal IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
+
+        ' Passes the order this model holds and the caller's mask unchanged, so the base class
+        ' decides which related data the server returns.
+        Return Await MyBase.GetItemAsync(Me.GroupEquipmentOrder, IncludeDependantsMask)
+
+    End Function
+
+#End Region 'Server Operations
+
+#Region "Client Operations"
+    ''' <summary>
+    ''' Completes only once the invoice lookup has finished loading.
+    ''' </summary>
+    Private Async Function EnsureInvoiceLookupsLoadedAsync() As Task
+
+        Await EnsureInvoiceTransID_DLInvoiceLKLoadedAsync()
+
+    End Function
+
+    Private Async Function EnsureGroupMemberLookupsLoadedAsync() As Task
+
+        Await EnsureGroupMemberID_GroupMemberLKLoadedAsync()
+
+    End Function
+
+#End Region 'Client Operations
+
+End Class

@@ -1,0 +1,74 @@
+Imports Tortenix.Xperios.Client
+Imports Tortenix.Xperios.Core
+Imports Tortenix.Xperios.Models
+Imports VelneNor
+Imports VelneNor.UmWeb.XupiterCore
+Imports VelneNor.UmWeb.XupiterCore.Models
+
+''' <summary>
+''' View model for one group membership; it adds loading of the membership this one was
+''' transferred to.
+''' </summary>
+Public Class GroupMemberViewModel
+    Inherits PupilActivityViewModel
+
+#Region "Aggregate Property Rules"
+
+    Public Overrides Async Function EnsureTerm3InvoiceLineID_DLInvoiceLineLKLoadedAsync() As System.Threading.Tasks.Task
+        'just call the base version
+        Await MyBase.EnsureTerm3InvoiceLineID_DLInvoiceLineLKLoadedAsync
+    End Function
+    Public Overrides Async Function EnsureTerm4InvoiceLineID_DLInvoiceLineLKLoadedAsync() As System.Threading.Tasks.Task
+        'just call the base version
+        Await MyBase.EnsureTerm4InvoiceLineID_DLInvoiceLineLKLoadedAsync
+    End Function
+    Public Overrides Async Function EnsureTerm5InvoiceLineID_DLInvoiceLineLKLoadedAsync() As System.Threading.Tasks.Task
+        'just call the base version
+        Await MyBase.EnsureTerm5InvoiceLineID_DLInvoiceLineLKLoadedAsync
+    End Function
+    Public Overrides Async Function EnsureTerm6InvoiceLineID_DLInvoiceLineLKLoadedAsync() As System.Threading.Tasks.Task
+        'just call the base version
+        Await MyBase.EnsureTerm6InvoiceLineID_DLInvoiceLineLKLoadedAsync
+    End Function
+
+    Public Overrides Async Function EnsureProgressedFrom_GroupMemberLKLoadedAsync() As System.Threading.Tasks.Task
+        'just call the base version
+        Await MyBase.EnsureProgressedFrom_GroupMemberLKLoadedAsync
+    End Function
+
+    Public Overrides Async Function EnsurePupilID_PupilLKLoadedAsync() As System.Threading.Tasks.Task
+        'just call the base version
+        Await MyBase.EnsurePupilID_PupilLKLoadedAsync
+    End Function
+
+    Public Async Function EnsureTransferedToGroupMemberViewModelLoadedAsync() As System.Threading.Tasks.Task
+        Dim oGroupMemberViewModelCollection As GroupMemberViewModelCollection = New GroupMemberViewModelCollection(Me.RootViewModel, Me.ParentViewModel, True)
+        ' The lookup treats this membership's GroupMemberID as the transferred-from key, so
+        ' the result is the membership that came after the transfer.
+        Dim oTransferedTo_GroupMember As ServerObjectReplyContext(Of GroupMemberViewModel) = Await oGroupMemberViewModelCollection.GroupMemberLookupByTransferedFromAsync(Me.GroupMemberID)
+
+        ' On failure nothing changes and no change is raised, so any earlier loaded value
+        ' stays.
+        If oTransferedTo_GroupMember.Success = False Then
+            Exit Function
+        Else
+            ' A successful reply with no object clears any earlier value.
+            Me.m_TransferedToGroupMemberViewModel = oTransferedTo_GroupMember.ReplyObject
+            If Me.m_TransferedToGroupMemberViewModel IsNot Nothing Then
+                ' The found membership is shown collapsed.
+                Me.m_TransferedToGroupMemberViewModel.MembershipIsExpanded = False
+            End If
+            ' This is raised after every successful lookup, even when nothing was found, so
+            ' bindings also see a cleared value.
+            Me.RaisePropertyChanged("TransferedToGroupMemberViewModel")
+        End If
+    End Function
+
+    Public Overrides Async Function EnsureAuditionApplicant_AuditionApplicantLKLoadedAsync() As System.Threading.Tasks.Task
+        'just call the base version
+        Await MyBase.EnsureAuditionApplicant_AuditionApplicantLKLoadedAsync
+    End Function
+
+#End Region
+
+End Class

@@ -1,0 +1,46 @@
+Imports Tortenix.Core
+Imports Tortenix.Xperios.Models
+
+Partial Public Class GroupMemberViewModel
+    Inherits PupilActivityViewModel
+
+    ''' <summary>
+    ''' Protected Friend function.
+    ''' </summary>
+    Protected Friend Async Function SendAuditionInviteEmailAsync(ByVal AuditionDsc As String) As Task(Of ServerReplyContext)
+        Dim ret As ServerReplyContext = Nothing
+        ' The proxy constructor takes this flag, so it must be resolved before the proxy is
+        ' created.
+        Dim UseMaster As Boolean = Await GetUseMasterAsync()
+
+        Using CP As New Tortenix.Xperios.ClientServices.GroupMemberClientProxy(UseMaster, False)
+        End Using
+
+
+        Return ret
+    End Function
+#Region "Calculate"
+
+    ''' <summary>
+    ''' Always returns a new reply context rather than Nothing.
+    ''' </summary>
+    Protected Friend Overrides Async Function CalculateValuesAsync() As Task(Of ServerReplyContext)
+        Dim ret As New ServerReplyContext
+        Dim UseMaster As Boolean = Await GetUseMasterAsync()
+
+        Using CP As New ClientServices.GroupMemberClientProxy(UseMaster, False)
+
+            With Me
+
+                ' Flags this record as changed so that it is treated as needing a save.
+                .Modified = True
+
+            End With
+        End Using
+
+        Return ret
+    End Function
+
+#End Region
+
+End Class

@@ -1,0 +1,255 @@
+Imports Tortenix.Core
+Imports Tortenix.Core.ViewModels
+Imports Tortenix.Xperios.Models
+Imports Tortenix.Xperios.DataProxy
+Imports Tortenix.Xperios.ClientServices
+
+Partial Public Class GroupMemberViewModel
+    Inherits PupilActivityViewModel
+
+#Region " Column Definitions "
+#End Region
+
+#Region "Update"
+
+    ''' <summary>
+    ''' Updates the item on the server
+    ''' </summary>
+    Protected Overrides Async Function UpdateAsync() As Task(Of ServerReplyContext)
+
+        ' A failing before-hook stops the update before any server call is made.
+        Dim updateReply As ServerReplyContext = Await Me.BeforeUpdateUserCodeAsync()
+        If Not (updateReply.Success) Then
+            Return updateReply
+        End If
+
+        Dim GroupMemberProxy As New GroupMemberProxy(Me.UseMaster, False)
+
+        updateReply = Await GroupMemberProxy.UpdateGroupMemberAsync(Me.ItemModel)
+        If Not (updateReply.Success) Then
+            Return updateReply
+        End If
+
+        ' The server has already saved the membership by this point, so a failing after-hook
+        ' returns its reply with the change stored but Modified still True.
+        updateReply = Await Me.AfterUpdateUserCodeAsync()
+        If Not (updateReply.Success) Then
+            Return updateReply
+        End If
+
+        ' Modified is cleared only after the before-hook, the server update and the after-hook
+        ' have all succeeded. Any earlier failure returns with the item still marked as changed.
+        Me.Modified = False
+        ' This reuses the proxy that performed the update. It runs after Modified is cleared, and
+        ' its outcome does not change the reply returned below.
+        Await Me.UpdateLKDataAsync(GroupMemberProxy)
+
+        Return updateReply
+
+    End Function
+
+    Public Shared Async Function UpdateGroupMemberToSyncAsync(ByVal ClientServicesProxy As GroupMemberClientServices.GroupMemberClientServicesProxy, ByVal ItemViewModel As GroupMemberViewModel) As Task
+
+        ' Added or modified wins over deleted because of the ElseIf. An item that is neither sends
+        ' nothing to the sync service.
+        If (ItemViewModel.ItemModel.WasAddedOrModified) Then
+
+            ' Only the properties copied below reach the sync service. Any other property stays as
+            ' a new GroupMemberModel holds it, so a field added to the membership must also be
+            ' copied here to be synced.
+            Dim UpdateModel As New GroupMemberModel
+
+            UpdateModel.GroupMemberID = ItemViewModel.GroupMemberID
+            UpdateModel.GroupID = ItemViewModel.GroupID
+            UpdateModel.PupilID = ItemViewModel.PupilID
+            UpdateModel.Status = ItemViewModel.Status
+            UpdateModel.StartDate = ItemViewModel.StartDate
+            UpdateModel.FinishDate = ItemViewModel.FinishDate
+            UpdateModel.Subject = ItemViewModel.Subject
+            UpdateModel.Part = ItemViewModel.Part
+            UpdateModel.PartLevel = ItemViewModel.PartLevel
+            UpdateModel.MemberNo = ItemViewModel.MemberNo
+            UpdateModel.Notes = ItemViewModel.Notes
+            UpdateModel.Booker = ItemViewModel.Booker
+            UpdateModel.InterestSource = ItemViewModel.InterestSource
+            UpdateModel.LeaveReason = ItemViewModel.LeaveReason
+            UpdateModel.ApplicationDateTime = ItemViewModel.ApplicationDateTime
+            UpdateModel.ApplicationRef = ItemViewModel.ApplicationRef
+            UpdateModel.AdditionalInformationXML = ItemViewModel.AdditionalInformationXML
+            UpdateModel.AdditionalInformationForm = ItemViewModel.AdditionalInformationForm
+            UpdateModel.Tags = ItemViewModel.Tags
+
+
+
+
+            UpdateModel.Debtor = ItemViewModel.Debtor
+            UpdateModel.ActivityRate = ItemViewModel.ActivityRate
+            UpdateModel.VATCode = ItemViewModel.VATCode
+            UpdateModel.VATRate = ItemViewModel.VATRate
+            UpdateModel.Fee = ItemViewModel.Fee
+            UpdateModel.Bursary1 = ItemViewModel.Bursary1
+            UpdateModel.Bursary1Amt = ItemViewModel.Bursary1Amt
+            UpdateModel.Bursary2 = ItemViewModel.Bursary2
+            UpdateModel.Bursary2Amt = ItemViewModel.Bursary2Amt
+            UpdateModel.Remission = ItemViewModel.Remission
+            UpdateModel.RemissionAmt = ItemViewModel.RemissionAmt
+            UpdateModel.Subsidy = ItemViewModel.Subsidy
+            UpdateModel.SubsidyAmt = ItemViewModel.SubsidyAmt
+            UpdateModel.DiscountDsc = ItemViewModel.DiscountDsc
+            UpdateModel.Discount = ItemViewModel.Discount
+            UpdateModel.MultiDiscountType = ItemViewModel.MultiDiscountType
+            UpdateModel.MultiDiscountValue = ItemViewModel.MultiDiscountValue
+            UpdateModel.MultiDiscount = ItemViewModel.MultiDiscount
+            UpdateModel.SiblingDiscountType = ItemViewModel.SiblingDiscountType
+            UpdateModel.SiblingDiscountValue = ItemViewModel.SiblingDiscountValue
+            UpdateModel.SiblingDiscount = ItemViewModel.SiblingDiscount
+            UpdateModel.GoodsValue = ItemViewModel.GoodsValue
+            UpdateModel.VATValue = ItemViewModel.VATValue
+            UpdateModel.Narrative = ItemViewModel.Narrative
+            UpdateModel.Experience = ItemViewModel.Experience
+            UpdateModel.Reason = ItemViewModel.Reason
+            UpdateModel.InviteAuditionSent = ItemViewModel.InviteAuditionSent
+            UpdateModel.InviteAuditionApplicant = ItemViewModel.InviteAuditionApplicant
+            UpdateModel.AuditionApplicant = ItemViewModel.AuditionApplicant
+            UpdateModel.AuditionApprovedDate = ItemViewModel.AuditionApprovedDate
+            UpdateModel.ShareContactInfo = ItemViewModel.ShareContactInfo
+            UpdateModel.LeaveRequestNotificationDate = ItemViewModel.LeaveRequestNotificationDate
+            UpdateModel.LeaveRequestDate = ItemViewModel.LeaveRequestDate
+            UpdateModel.LeaveRequestInfo = ItemViewModel.LeaveRequestInfo
+            UpdateModel.LeaveReasonInfo = ItemViewModel.LeaveReasonInfo
+            UpdateModel.AcademicYear = ItemViewModel.AcademicYear
+            UpdateModel.OfferDate = ItemViewModel.OfferDate
+            UpdateModel.AcceptedDate = ItemViewModel.AcceptedDate
+            UpdateModel.ProgressedFrom = ItemViewModel.ProgressedFrom
+            UpdateModel.ProgressedNotification = ItemViewModel.ProgressedNotification
+            UpdateModel.TransferedFrom = ItemViewModel.TransferedFrom
+
+
+            ' All six term invoice line IDs are sent, although this class loads lookups only for
+            ' terms one to three.
+            UpdateModel.Term1InvoiceLineID = ItemViewModel.Term1InvoiceLineID
+            UpdateModel.Term2InvoiceLineID = ItemViewModel.Term2InvoiceLineID
+            UpdateModel.Term3InvoiceLineID = ItemViewModel.Term3InvoiceLineID
+            UpdateModel.Term4InvoiceLineID = ItemViewModel.Term4InvoiceLineID
+            UpdateModel.Term5InvoiceLineID = ItemViewModel.Term5InvoiceLineID
+            UpdateModel.Term6InvoiceLineID = ItemViewModel.Term6InvoiceLineID
+
+
+            Await ClientServicesProxy.UpdateGroupMemberToSyncAsync(True, UpdateModel)
+
+        ElseIf (ItemViewModel.ItemModel.WasDeleted) Then
+
+            ' A deletion sends only the GroupMemberID, not the copied field set.
+            Await ClientServicesProxy.DeleteGroupMemberToSyncAsync(True, ItemViewModel.GroupMemberID)
+
+        End If
+
+    End Function
+
+#End Region
+
+#Region "Look Up Data"
+
+    ''' <summary>
+    ''' Loads the lookup data
+    ''' </summary>
+    Protected Overrides Async Function LoadLookupsAsync() As Task(Of Boolean)
+
+        Await MyBase.LoadLookupsAsync
+
+        ' LookupsLoaded is set only after the base lookups have been awaited. True is returned
+        ' whatever the base call reported.
+        Me.LookupsLoaded = True
+
+        Return True
+
+    End Function
+#End Region
+
+#Region "Invoice Lines"
+
+#Region "  AuditionApplicant_AuditionApplicantLK "
+
+    ''' <summary>
+    ''' These public methods each forward to the matching Ensure method, so a view can request a
+    ''' single lookup list without loading them all.
+    ''' </summary>
+    Public Async Function LoadAuditionApplicant_AuditionApplicantLKAsync() As Task
+
+        Await Me.EnsureAuditionApplicant_AuditionApplicantLKLoadedAsync()
+
+    End Function
+
+#End Region
+
+
+#Region "  InviteAuditionApplicant_AuditionApplicantLK "
+
+    Public Async Function LoadInviteAuditionApplicant_AuditionApplicantLKAsync() As Task
+
+        Await Me.EnsureInviteAuditionApplicant_AuditionApplicantLKLoadedAsync()
+
+    End Function
+
+#End Region
+
+
+#Region "  Booker_BookerLK "
+
+    Public Async Function LoadBooker_BookerLKAsync() As Task
+
+        Await Me.EnsureBooker_BookerLKLoadedAsync()
+
+    End Function
+
+#End Region
+
+
+#Region "  Debtor_DebtorLK "
+
+    Public Async Function LoadDebtor_DebtorLKAsync() As Task
+
+        Await Me.EnsureDebtor_DebtorLKLoadedAsync()
+
+    End Function
+
+#End Region
+
+
+#Region "  Term1InvoiceLineID_DLInvoiceLineLK "
+
+    Public Async Function LoadTerm1InvoiceLineID_DLInvoiceLineLKAsync() As Task
+
+        Await Me.EnsureTerm1InvoiceLineID_DLInvoiceLineLKLoadedAsync()
+
+    End Function
+
+#End Region
+
+
+#Region "  Term2InvoiceLineID_DLInvoiceLineLK "
+
+    Public Async Function LoadTerm2InvoiceLineID_DLInvoiceLineLKAsync() As Task
+
+        Await Me.EnsureTerm2InvoiceLineID_DLInvoiceLineLKLoadedAsync()
+
+    End Function
+
+#End Region
+
+
+#Region "  Term3InvoiceLineID_DLInvoiceLineLK "
+
+    Public Async Function LoadTerm3InvoiceLineID_DLInvoiceLineLKAsync() As Task
+
+        Await Me.EnsureTerm3InvoiceLineID_DLInvoiceLineLKLoadedAsync()
+
+    End Function
+
+#End Region
+
+
+#End Region
+
+
+End Class

@@ -1,0 +1,11 @@
+#Region " Imports "
+
+Imports Tortenix.Xperios.Models
+Imports Tortenix.Xperios.Core
+
+#End Region
+
+Partial Public Class HireViewModel
+	Inherits PupilActivityViewModel
+
+End Class

@@ -1,0 +1,141 @@
+#Region " Imports "
+
+Imports Tortenix.Core
+Imports Tortenix.Core.Models
+Imports Tortenix.Core.ViewModels
+Imports Tortenix.Xperios.DataProxy
+Imports Tortenix.Xperios.Models
+Imports Tortenix.Xperios.ClientServices
+
+#End Region
+
+#Region "Hire ViewModel "
+
+Partial Public Class HireViewModel
+  Inherits PupilActivityViewModel
+
+#Region " Overloaded Properties "
+
+  ''' <summary>
+  ''' Async Sub, so the caller does not wait for the lookup or see its exceptions. A failure is
+  ''' reported through DisplayErrorMessage instead.
+  ''' </summary>
+  Private Async Sub OnTerm4InvoiceLineIDChanged()
+    ' Calls the server only when no summary is cached or the cached one belongs to a different
+    ' invoice line.
+    If Me.m_Term4InvoiceLineID_DLInvoiceLineLK Is Nothing OrElse Me.m_Term4InvoiceLineID_DLInvoiceLineLK.ID <> Me.Term4InvoiceLineID Then
+      Dim Proxy As New DataProxy.DLInvoiceLineProxy(Me.UseMaster, False)
+      ' .Value expects Term4InvoiceLineID to hold a value when this runs.
+      Dim LookupReply As ServerLKModelReplyContext(Of LKDLInvoiceLineModel) = Await Proxy.DLInvoiceLineLookupItemAsync(Me.Term4InvoiceLineID.Value)
+      If Not LookupReply.Success Then
+        ' On failure the cached summary is left as it was. The next change of the ID tries the
+        ' lookup again.
+        BaseViewModel.DisplayErrorMessage("Lookup DLInvoiceLine", LookupReply.ErrorContext, Nothing)
+      Else
+        Me.m_Term4InvoiceLineID_DLInvoiceLineLK = New LKDLInvoiceLineViewModel With {.LKDLInvoiceLineModel = LookupReply.Model}
+        RaisePropertyChanged("Term4InvoiceLineID_DLInvoiceLineLK")
+        ' The display name is read from the summary, so bindings to it are refreshed along with
+        ' the summary.
+        RaisePropertyChanged("Term4InvoiceLineID_DisplayName")
+        ' Runs after both notifications, so the summary is already stored and announced.
+        LookupPopulated("Term4InvoiceLineID_DLInvoiceLineLK")
+      End If
+    End If
+  End Sub
+
+  Private Async Sub OnTerm5InvoiceLineIDChanged()
+    ' Same pattern as term 4: only calls the server when the cached summary is missing or stale.
+    If Me.m_Term5InvoiceLineID_DLInvoiceLineLK Is Nothing OrElse Me.m_Term5InvoiceLineID_DLInvoiceLineLK.ID <> Me.Term5InvoiceLineID Then
+      Dim Proxy As New DataProxy.DLInvoiceLineProxy(Me.UseMaster, False)
+      Dim LookupReply As ServerLKModelReplyContext(Of LKDLInvoiceLineModel) = Await Proxy.DLInvoiceLineLookupItemAsync(Me.Term5InvoiceLineID.Value)
+      If Not LookupReply.Success Then
+        BaseViewModel.DisplayErrorMessage("Lookup DLInvoiceLine", LookupReply.ErrorContext, Nothing)
+      Else
+        Me.m_Term5InvoiceLineID_DLInvoiceLineLK = New LKDLInvoiceLineViewModel With {.LKDLInvoiceLineModel = LookupReply.Model}
+        RaisePropertyChanged("Term5InvoiceLineID_DLInvoiceLineLK")
+        RaisePropertyChanged("Term5InvoiceLineID_DisplayName")
+        LookupPopulated("Term5InvoiceLineID_DLInvoiceLineLK")
+      End If
+    End If
+  End Sub
+
+  Private Async Sub OnTerm6InvoiceLineIDChanged()
+    ' Same pattern as term 4: only calls the server when the cached summary is missing or stale.
+    If Me.m_Term6InvoiceLineID_DLInvoiceLineLK Is Nothing OrElse Me.m_Term6InvoiceLineID_DLInvoiceLineLK.ID <> Me.Term6InvoiceLineID Then
+      Dim Proxy As New DataProxy.DLInvoiceLineProxy(Me.UseMaster, False)
+      Dim LookupReply As ServerLKModelReplyContext(Of LKDLInvoiceLineModel) = Await Proxy.DLInvoiceLineLookupItemAsync(Me.Term6InvoiceLineID.Value)
+      If Not LookupReply.Success Then
+        BaseViewModel.DisplayErrorMessage("Lookup DLInvoiceLine", LookupReply.ErrorContext, Nothing)
+      Else
+        Me.m_Term6InvoiceLineID_DLInvoiceLineLK = New LKDLInvoiceLineViewModel With {.LKDLInvoiceLineModel = LookupReply.Model}
+        RaisePropertyChanged("Term6InvoiceLineID_DLInvoiceLineLK")
+        RaisePropertyChanged("Term6InvoiceLineID_DisplayName")
+        LookupPopulated("Term6InvoiceLineID_DLInvoiceLineLK")
+      End If
+    End If
+  End Sub
+
+  Private Async Sub OnTransferedFromChanged()
+    ' Same caching rule, applied to the hire this one was transferred from.
+    If Me.m_TransferedFrom_HireLK Is Nothing OrElse Me.m_TransferedFrom_HireLK.ID <> Me.TransferedFrom Then
+      Dim Proxy As New DataProxy.HireProxy(Me.UseMaster, False)
+      Dim LookupReply As ServerLKModelReplyContext(Of LKHireModel) = Await Proxy.HireLookupItemAsync(Me.TransferedFrom.Value)
+      If Not LookupReply.Success Then
+        BaseViewModel.DisplayErrorMessage("Lookup Hire", LookupReply.ErrorContext, Nothing)
+      Else
+        Me.m_TransferedFrom_HireLK = New LKHireViewModel With {.LKHireModel = LookupReply.Model}
+        RaisePropertyChanged("TransferedFrom_HireLK")
+        RaisePropertyChanged("TransferedFrom_DisplayName")
+        LookupPopulated("TransferedFrom_HireLK")
+      End If
+    End If
+  End Sub
+
+  Private Async Sub OnProgressedFromChanged()
+    ' Same caching rule, applied to the hire this one was progressed from.
+    If Me.m_ProgressedFrom_HireLK Is Nothing OrElse Me.m_ProgressedFrom_HireLK.ID <> Me.ProgressedFrom Then
+      Dim Proxy As New DataProxy.HireProxy(Me.UseMaster, False)
+      Dim LookupReply As ServerLKModelReplyContext(Of LKHireModel) = Await Proxy.HireLookupItemAsync(Me.ProgressedFrom.Value)
+      If Not LookupReply.Success Then
+        BaseViewModel.DisplayErrorMessage("Lookup Hire", LookupReply.ErrorContext, Nothing)
+      Else
+        Me.m_ProgressedFrom_HireLK = New LKHireViewModel With {.LKHireModel = LookupReply.Model}
+        RaisePropertyChanged("ProgressedFrom_HireLK")
+        RaisePropertyChanged("ProgressedFrom_DisplayName")
+        LookupPopulated("ProgressedFrom_HireLK")
+      End If
+    End If
+  End Sub
+
+  Private Async Sub OnPupilIDChanged()
+    ' Same caching rule, applied to the pupil summary.
+    If Me.m_PupilID_PupilLK Is Nothing OrElse Me.m_PupilID_PupilLK.ID <> Me.PupilID Then
+      Dim Proxy As New DataProxy.PupilProxy(Me.UseMaster, False)
+      Dim LookupReply As ServerLKModelReplyContext(Of LKPupilModel) = Await Proxy.PupilLookupItemAsync(Me.PupilID.Value)
+      If Not LookupReply.Success Then
+        BaseViewModel.DisplayErrorMessage("Lookup Pupil", LookupReply.ErrorContext, Nothing)
+      Else
+        Me.m_PupilID_PupilLK = New LKPupilViewModel With {.LKPupilModel = LookupReply.Model}
+        RaisePropertyChanged("PupilID_PupilLK")
+        RaisePropertyChanged("PupilID_DisplayName")
+        LookupPopulated("PupilID_PupilLK")
+      End If
+    End If
+  End Sub
+
+#End Region
+
+#Region " Ensure Item Loaded "
+
+  Protected Overrides Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
+    ' Lookup lists are awaited before the base load, so they are in place before the record is
+    ' loaded.
+    Dim LookupsLoaded As Boolean = Await Me.ParentCollection.LoadLookupsAsync
+    Return Await MyBase.EnsureItemLoadedAsync
+  End Function
+
+#End Region
+
+End Class
+
+#End Region

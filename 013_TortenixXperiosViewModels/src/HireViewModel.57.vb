@@ -1,0 +1,218 @@
+Imports Tortenix.Core.DataEnums
+Imports Tortenix.Core
+Imports Tortenix.Xperios.Models
+Imports Tortenix.Xperios.Shared.ViewModels
+
+Partial Public Class HireViewModel
+
+#Region " Custom Methods "
+
+    ''' <summary>
+    ''' The RemissionEvidenceViewModelCollection must already be loaded by
+    ''' LoadRemissionEvidenceAsync. An empty list gives 0, and amounts of 12.50 and 7.50 give
+    ''' 20.00.
+    ''' </summary>
+    Public Function GetAllRemissionsValue() As Decimal
+
+        Dim lAmount As Decimal = 0
+
+        For Each lItem As RemissionEvidenceViewModel In RemissionEvidenceViewModelCollection.VmList
+            lAmount = lAmount + lItem.AmountRemitted
+        Next
+
+        Return lAmount
+
+    End Function
+
+#End Region
+
+#Region " Async Methods "
+
+    Public Overrides Async Function UpdateAsync() As Task(Of ServerReplyContext)
+
+        Dim lReply As ServerReplyContext
+
+        ' When assignments exist, the save goes through the assignment collection with
+        ' UpdateAll and the base update is not called. The collection's reply is returned
+        ' instead.
+        If HireAssignmentViewModelCollection IsNot Nothing Then
+            lReply = Await HireAssignmentViewModelCollection.UpdateListAsync(ObjectStateActionEnum.UpdateAll)
+        Else
+            lReply = Await MyBase.UpdateAsync()
+        End If
+
+        Return lReply
+
+    End Function
+
+    Public Async Function LoadRemissionEvidenceAsync() As Task(Of ServerReplyContext)
+
+        Dim lReply As ServerReplyContext = New ServerReplyContext
+
+        ' Evidence is fetched only once. The collection is kept even if the fetch fails, so
+        ' later calls return a default reply without fetching again.
+        If RemissionEvidenceViewModelCollection Is Nothing Then
+
+            RemissionEvidenceViewModelCollection = New RemissionEvidenceViewModelCollection
+            RemissionEvidenceViewModelCollection.InitialiseViewModel()
+
+            lReply = Await RemissionEvidenceViewModelCollection.GetItemsByHireIDAsync(HireID)
+
+            If lReply.Success Then
+                RaisePropertyChanged("RemissionEvidenceViewModelCollection")
+            Else
+                DisplayErrorMessage(XperiosLanguage.GetLanguageString("LoadRemissionEvidence", "LoadAsync Remission Evidence"), lReply.ErrorContext, Nothing)
+            End If
+
+        End If
+
+        ' This is raised even when nothing was loaded, so the tab visibility is always
+        ' re-evaluated.
+        RaisePropertyChanged("TabEvidence_Visible")
+
+        Return lReply
+
+    End Function
+
+    Public Async Function LoadAsync() As Task(Of ServerReplyContext)
+
+        ' Lookups are loaded before the item so it can bind against them.
+        Await ParentCollection.LoadLookupsAsync()
+
+        Dim lReply As ServerReplyContext = Await EnsureItemLoadedAsync()
+
+        If Not lReply.Success Then
+            DisplayErrorMessage("LoadAsync Group Member", lReply.ErrorContext, Nothing)
+        Else
+            RaisePropertyChanged("AdditionalInformationXML_Formatted")
+        End If
+
+        Return lReply
+
+    End Function
+
+    Public Async Function LoadHireAssignmentsAsync() As Task
+
+        ' HireAssignmentsLoaded is set only on success, so a failed load is retried on the
+        ' next call.
+        If Not HireAssignmentsLoaded Then
+
+            Dim lReply As ServerReplyContext = Await HireAssignmentViewModelCollection.LoadAssignmentsByHireIDLookupAsync(HireID)
+
+            If Not lReply.Success Then
+                DisplayErrorMessage("Get Hire Assignments", lReply.ErrorContext, Nothing)
+            Else
+                ' Sorting by DateProvided before filtering makes LastOrDefault pick the most
+                ' recently provided unreturned assignment. If every assignment has a
+                ' DateReturned, or there are none, the current assignment becomes Nothing.
+                CurrentHireAssignmentViewModel = HireAssignmentViewModelCollection.VmList.OrderBy(Function(x) x.DateProvided).Where(Function(x) Not x.DateReturned.HasValue).LastOrDefault()
+                HireAssignmentsLoaded = True
+                RaisePropertyChanged("QuantityAssigned")
+                RaisePropertyChanged("QuantityAssignedColour")
+            End If
+
+        End If
+
+    End Function
+
+    Public Async Function LoadTeacherContactAsync() As Task(Of ServerReplyContext)
+
+        Dim lReply As ServerReplyContext = New ServerReplyContext
+
+        ' With no TeacherID, or an already loaded contact, this returns a new reply without
+        ' any lookup.
+        If m_TeacherContactViewModel Is Nothing AndAlso TeacherID.HasValue Then
+
+            m_TeacherContactViewModel = New ContactViewModel(ParentUpdateableViewModel, ParentContainerViewModel, Me, True) With {.ID = TeacherID.Value}
+
+            lReply = Await m_TeacherContactViewModel.GetLookupItemAsync()
+
+            If Not lReply.Success Then
+                DisplayErrorMessage("LoadAsync Teacher Contact Lookup", lReply.ErrorContext, Nothing)
+            Else
+                RaisePropertyChanged("TeacherContactViewModel")
+            End If
+
+        End If
+
+        Return lReply
+
+    End Function
+
+    Public Async Function LoadSchoolContactAsync() As Task(Of ServerReplyContext)
+
+        Dim lReply As ServerReplyContext = New ServerReplyContext
+
+        If m_SchoolContactViewModel Is Nothing AndAlso SchoolID.HasValue Then
+
+            m_SchoolContactViewModel = New ContactViewModel(ParentUpdateableViewModel, ParentContainerViewModel, Me, True) With {.ID = SchoolID.Value}
+
+            lReply = Await m_SchoolContactViewModel.GetLookupItemAsync()
+
+            If Not lReply.Success Then
+                DisplayErrorMessage("LoadAsync School Contact Lookup", lReply.ErrorContext, Nothing)
+            Else
+                RaisePropertyChanged("SchoolContactViewModel")
+            End If
+
+        End If
+
+        Return lReply
+
+    End Function
+
+    Public Async Function LoadCentreContactAsync() As Task(Of ServerReplyContext)
+
+        Dim lReply As ServerReplyContext = New ServerReplyContext
+
+        If m_CentreContactViewModel Is Nothing AndAlso CentreID.HasValue Then
+
+            m_CentreContactViewModel = New ContactViewModel(ParentUpdateableViewModel, ParentContainerViewModel, Me, True) With {.ID = CentreID.Value}
+
+            lReply = Await m_CentreContactViewModel.GetLookupItemAsync()
+
+            If Not lReply.Success Then
+                DisplayErrorMessage("LoadAsync Centre Contact Lookup", lReply.ErrorContext, Nothing)
+            Else
+                RaisePropertyChanged("CentreContactViewModel")
+            End If
+
+        End If
+
+        Return lReply
+
+    End Function
+
+    Public Async Function AssignResourceAsync(pResource As LKResourceModel, pProvided As Boolean, pDateReturnDue As Date?) As Task
+
+        ' DateProvided takes a second reading of Now, so it can differ slightly from
+        ' DateAssigned.
+        Dim lModel As New HireAssignmentModel With {.DateAssigned = Now, .DateReturnDue = pDateReturnDue, .HireID = HireID, .ResourceID = pResource.ResourceID}
+
+        If pProvided Then
+            lModel.DateProvided = Now
+        End If
+
+        ' This must come after DateProvided is set so the lookup row copies the provided date.
+        ' The resource's descriptive fields come from pResource, not from lModel.
+        Dim lLKModel As New LKHireAssignmentModel With {.DateAssigned = lModel.DateAssigned, .DateProvided = lModel.DateProvided, .DateReturnDue = lModel.DateReturnDue, .HireAssignment = lModel.HireAssignment, .HireID = lModel.HireID, .ResourceCategoryType = pResource.ResourceCategoryType, .RefID = pResource.RefID, .ResourceDsc = pResource.ResourceDsc, .ResourceID = lModel.ResourceID}
+
+        Dim lViewModel As New HireAssignmentViewModel(HireAssignmentViewModelCollection, True, lModel, New LKHireAssignmentViewModel With {.LKBaseModel = lLKModel}, True)
+
+        Await lViewModel.LoadLookupsAsync()
+
+        HireAssignmentViewModelCollection.RaisePropertyChanged("AssignmentsVisible")
+        ' The refresh makes the first record current, so the new assignment has to be set as
+        ' current after it.
+        HireAssignmentViewModelCollection.RefreshCollectionList(SetCurrentRecordEnum.First)
+        HireAssignmentViewModelCollection.CurrentListViewModel = lViewModel
+        Status = "A"
+        RaisePropertyChanged("QuantityAssigned")
+        RaisePropertyChanged("QuantityAssignedColour")
+        ResourcesAssigned = True
+
+    End Function
+
+#End Region
+
+End Class

@@ -1,0 +1,12 @@
+Imports Tortenix.Xperios.Models
+
+''' <summary>
+''' Cancel-reason lookup exposing its model and a read-only description.
+''' </summary>
+Public Interface ILKActivityCancelReasonViewModel
+    Inherits ILKBaseViewModel
+
+    Property LKActivityCancelReasonModel As LKActivityCancelReasonModel
+    ReadOnly Property ActivityCancelReasonDsc As String
+
+End Interface

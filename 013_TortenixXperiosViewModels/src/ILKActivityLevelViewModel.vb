@@ -1,0 +1,12 @@
+Imports Tortenix.Xperios.Models
+
+''' <summary>
+''' Level lookup exposing its model and a read-only description.
+''' </summary>
+Public Interface ILKActivityLevelViewModel
+    Inherits ILKBaseViewModel
+
+    Property LKActivityLevelModel As LKActivityLevelModel
+    ReadOnly Property ActivityLevelDsc As String
+
+End Interface

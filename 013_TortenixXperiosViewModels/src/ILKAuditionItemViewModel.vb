@@ -1,0 +1,22 @@
+''' <summary>
+''' One item within an audition, ordered by Position. Only learning location and teacher name have a
+''' Mandatory flag paired with their Request flag.
+''' </summary>
+Public Interface ILKAuditionItemViewModel
+    Inherits ILKBaseViewModel
+    Property LKAuditionItemModel() As Models.LKAuditionItemModel
+    ReadOnly Property AuditionItemDsc As String
+    ReadOnly Property Audition As Guid
+    ReadOnly Property Position As Integer
+    ReadOnly Property AuditionItemInstructions As String
+    ReadOnly Property Mandatory As Boolean
+    ReadOnly Property RequestGenre As Boolean
+    ReadOnly Property RequestSubject As Boolean
+    ReadOnly Property RequestSubjectLearningDuration As Boolean
+    ReadOnly Property RequestExam As Boolean
+    ReadOnly Property RequestLearningAt As Boolean
+    ReadOnly Property RequestLearningAtMandatory As Boolean
+    ReadOnly Property RequestTeacherName As Boolean
+    ReadOnly Property RequestTeacherNameMandatory As Boolean
+    ReadOnly Property RequestTimeSlot As Boolean
+End Interface

@@ -1,0 +1,6 @@
+''' <summary>
+''' Single synchronous save hook that returns nothing.
+''' </summary>
+Public Interface ITaskPanelViewModel
+    Sub TaskPanelSave()
+End Interface

@@ -1,0 +1,40 @@
+Imports Tortenix.Xperios.Models
+Imports Tortenix.Xperios.DataProxy
+Imports Tortenix.Xperios.Core
+
+Partial Public Class SchoolViewModel
+    Inherits RecordCardBaseViewModel(Of SchoolModel)
+    Implements IContactTypeViewModel
+    Implements IActivityClientViewModel
+
+    Public Async Function UpdateLKDataAsync(SchoolProxy As SchoolProxy) As Task  ' DSR-18925 additional parameter with SchoolCategory,Prospectus, FinancialCode  
+        ' Added or edited records are checked before deletion, so only one request is sent per
+        ' call; an unchanged record sends nothing.
+        If Me.ItemModel.WasAddedOrModified Then
+            Dim s As New SchoolModel With {
+                .SchoolID = Me.SchoolID,
+                .DFENumber = DfeNumber,
+                .BillingMethod = BillingMethod,
+                .Area = Area,
+                .SchoolType = SchoolType,
+                .Funding = Funding,
+                .LocalAuthority = LocalAuthority,
+                .Ward = Ward,
+                .SchoolCategory = Me.SchoolCategory,
+                .Prospectus = Me.Prospectus,
+                .FinancialCode = Me.FinancialCode,
+.LastSLANotification = Me.LastSLANotification, ' DSR-30274
+.LastConfirmDiaryNotification = Me.LastConfirmDiaryNotification,
+.Manager = Me.Manager
+                   }
+            s.Archive = Archive
+            ' CByte throws an OverflowException if the numeric value is outside 0 to 255.
+            s.AlternativeTermBreak = CByte(AlternativeTermBreak) 'DSR-29495
+            Await SchoolProxy.UpdateSchoolToSyncAsync(True, s)
+        ElseIf Me.ItemModel.WasDeleted Then
+            ' A deletion sends only the school ID, not the record's details.
+            Await SchoolProxy.DeleteSchoolToSyncAsync(True, SchoolID)
+        End If
+    End Function
+
+End Class

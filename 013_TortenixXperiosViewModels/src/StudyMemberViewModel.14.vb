@@ -1,0 +1,130 @@
+Imports Tortenix.Xperios.Core
+Imports Tortenix.Xperios.DataProxy
+Imports Tortenix.Xperios.Models
+
+
+Partial Public Class StudyMemberViewModel
+	Inherits PupilActivityViewModel
+	Implements ITaskPanelViewModel
+
+	Public Async Function GetStudyMemberItemViewModelsAsync(Optional forceReReadOfItems As Boolean = False) As Task(Of ServerReplyContext)
+		' A forced reread discards the current collection before the server call, so a failed
+		' load leaves a new collection rather than the old lines.
+		If Me.StudyMemberItemViewModelCollection Is Nothing Or forceReReadOfItems Then
+			Me.StudyMemberItemViewModelCollection = New StudyMemberItemViewModelCollection(Me.RootViewModel, Me, True)
+			Dim serverReply As ServerModelListReplyContext(Of StudyMemberItemModel) = Await Me.StudyMemberItemViewModelCollection.GetItemsByStudyMemberAsync(Me.StudyMember, False)
+
+			If Not serverReply.Success Then
+				DisplayErrorMessage("LoadAsync Strudy Items", serverReply.ErrorContext, True, Nothing)
+			Else
+				' Lines are recalculated before the totals are raised, so the formatted totals
+				' reflect the recalculated lines.
+				For Each studyMemberItem In Me.StudyMemberItemViewModelCollection.VmList
+					studyMemberItem.Calculate()
+				Next studyMemberItem
+				RaisePropertyChanged("StudyMemberItemViewModelCollection")
+				RaisePropertyChanged("TotalCharge_Formatted")
+				RaisePropertyChanged("TotalDiscount_Formatted")
+			End If
+
+			Return serverReply
+		End If
+
+		' The collection is already loaded and no reread was asked for, so no server call is
+		' made.
+		Return New ServerReplyContext
+	End Function
+
+	Public Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
+		Dim serverReply As ServerReplyContext
+		If Me.ItemModel Is Nothing Then
+			serverReply = Await GetItemAsync(0)
+		Else
+			serverReply = New ServerReplyContext
+		End If
+
+		Return serverReply
+	End Function
+
+	Public Async Function SaveAsync() As Task(Of ServerReplyContext) Implements ITaskPanelViewModel.SaveAsync
+		Return Await SaveStudyMemberAsync()
+	End Function
+
+	''' <summary>
+	''' As an Async Sub this cannot be awaited by the panel, so a failed save is reported to the
+	''' user here.
+	''' </summary>
+	Public Async Sub SaveDataService() Implements ITaskPanelViewModel.SaveDataService
+		If Me.Modified Then
+			Dim serverReply = Await SaveDataAsync()
+			If Not serverReply.Success Then
+				DisplayErrorMessage("Save Study Member", serverReply.ErrorContext, True, Nothing)
+			End If
+		End If
+	End Sub
+
+	Public Sub SaveData() Implements ITaskPanelViewModel.SaveData
+
+	End Sub
+
+	Public Async Function LoadAsync() As Task(Of ServerReplyContext)
+		Dim serverReply As ServerReplyContext
+		If Me.ItemModel Is Nothing Then
+			serverReply = Await EnsureItemLoadedAsync()
+			If serverReply.Success Then
+				Await ParentCollection.LoadLookupsAsync()
+			End If
+		Else
+			serverReply = New ServerReplyContext
+		End If
+
+		Return serverReply
+	End Function
+
+	Public Async Function CalculateAsync() As Task(Of ServerObjectReplyContext(Of CalculationOutput))
+		Return Await Task.FromResult(New ServerObjectReplyContext(Of CalculationOutput))
+	End Function
+
+	Public Async Function GetItemAsync(dependantsMask As Integer) As Task(Of ServerReplyContext)
+		Return Await GetItemAsync(Me.StudyMember, dependantsMask)
+	End Function
+
+	Public Async Function GetItemAsync(studyMemberId As Integer, dependantsMask As Integer) As Task(Of ServerReplyContext)
+		Me.IncludeDependantsMask = dependantsMask
+		' Returns without reloading when no update is required.
+		If Not Await UpdateRequiredAsync() Then
+			Return New ServerReplyContext
+		End If
+
+		' Lookups are loaded here only when there is no parent collection.
+		If Me.ParentCollection Is Nothing Then
+			Me.LookupsLoaded = Await LoadLookupsAsync()
+		End If
+
+		BeforeGetItem()
+		Dim serverReply As ServerModelReplyContext(Of StudyMemberModel) = Await New StudyMemberProxy(Me.UseMaster, False).GetStudyMemberModelAsync(studyMemberId)
+		If serverReply.Success Then
+			' A successful reply with no model is turned into a not-found failure.
+			If serverReply.Model Is Nothing Then
+				serverReply.ResultInformation = ""
+				serverReply.Success = False
+				serverReply.ErrorContext = New ErrorContext(String.Format("StudyMember with ID {0} not found", studyMemberId), "", "")
+				Return serverReply.ToServerReplyContext()
+			End If
+
+			Me.ItemModel = serverReply.Model
+			Await LoadLinkedTablesAsync()
+			Await AfterGetItemAsync()
+			' Cleared after the load hooks, so anything they set is not kept as an unsaved
+			' change.
+			Me.Modified = False
+		End If
+
+		Return serverReply.ToServerReplyContext()
+	End Function
+
+	Public Async Function LoadLinkedTablesAsync() As Task(Of ServerReplyContext)
+		Return Await Task.FromResult(New ServerReplyContext)
+	End Function
+
+End Class

@@ -1,0 +1,275 @@
+Imports Zendevio.ViewModels
+Imports Tortenix.Xperios.Models
+Imports Tortenix.Core.ViewModels
+Imports Tortenix.Core
+Imports Tortenix.Xperios.DataProxy
+
+Public Class StudyMemberViewModel
+    Inherits PupilActivityViewModel
+    Implements ITaskPanelViewModel
+
+    Private Shared gTaskPanelDefinition As TaskPanelDefinition
+    Private Shared gStudyMemberTaskGroup As TaskGroup
+    Private Shared gStudyMemberReportsTaskGroup As TaskGroup
+    Private Shared gCreateSendSubscriptionTasks As List(Of TaskDefinition(Of StudyMemberViewModel))
+    Private Shared gReportsTasks As List(Of TaskDefinition(Of StudyMemberViewModel))
+    Private Shared gOnlineClassesTasks As List(Of TaskDefinition(Of StudyMemberViewModel))
+
+#Region " Controls "
+
+
+#End Region
+
+
+#Region " Construction and Destruction "
+
+    Public Sub New()
+        MyBase.New()
+
+    End Sub
+
+
+#End Region
+
+#Region " Validation "
+
+    Protected Overrides Function MyValidate(errorList As List(Of String), checkOtherObjects As Boolean) As Boolean
+
+        Return MyBase.MyValidate(errorList, checkOtherObjects)
+    End Function
+
+
+#End Region
+
+#Region " Lookups "
+
+    Private m_PupilID_PupilLK As LKPupilViewModel
+
+
+    Public Async Function LoadPupilID_PupilLKAsync() As Task
+
+        ' The cached lookup is fetched again only when it is missing or its ID differs from
+        ' PupilID. A failed fetch keeps any earlier lookup, and PupilID must have a value for the
+        ' fetch.
+        If Me.m_PupilID_PupilLK Is Nothing OrElse Me.m_PupilID_PupilLK.ID <> Me.PupilID Then
+            Dim response = Await New PupilProxy(Me.UseMaster, False).PupilLookupItemAsync(Me.PupilID.Value)
+            If Not response.Success Then
+                DisplayErrorMessage("Lookup Pupil", response.ErrorContext, Nothing)
+            Else
+                Me.m_PupilID_PupilLK = New LKPupilViewModel() With {.LKPupilModel = response.Model}
+                Me.RaisePropertyChanged("PupilID_PupilLK")
+                Me.RaisePropertyChanged("PupilID_DisplayName")
+                Me.LookupPopulated("PupilID_PupilLK")
+            End If
+        End If
+
+    End Function
+
+    Public Overrides ReadOnly Property PupilID_DisplayName As String
+        Get
+            Return PupilID_PupilLK?.DisplayName
+        End Get
+    End Property
+    Public Overrides ReadOnly Property PupilID_PupilLK As LKPupilViewModel
+        Get
+            Return Me.m_PupilID_PupilLK
+        End Get
+    End Property
+
+
+    Private m_PreviousStudyMember_StudyMemberLK As LKStudyMemberViewModel
+
+    Public Sub StudyMemberLookupItemByStudyMember_StudyMember_Populated(ID As System.Guid)
+        ' The grandparent collection must be a StudyMemberViewModelCollection, or this cast
+        ' throws. The ID argument is not used.
+        DirectCast(Me.ParentCollection.ParentCollection, StudyMemberViewModelCollection).RefreshStudyZero()
+
+    End Sub
+
+
+    Public Async Function LoadPreviousStudyMember_StudyMemberLKAsync() As Task
+
+        ' This uses the same caching rule as the pupil lookup. PreviousStudyMember must have a
+        ' value before a fetch.
+        If Me.m_PreviousStudyMember_StudyMemberLK Is Nothing OrElse Me.m_PreviousStudyMember_StudyMemberLK.ID <> Me.PreviousStudyMember Then
+            Dim response = Await New StudyMemberProxy(Me.UseMaster, False).StudyMemberLookupItemAsync(Me.PreviousStudyMember.Value)
+            If Not response.Success Then
+                DisplayErrorMessage("Lookup StudyMember", response.ErrorContext, Nothing)
+            Else
+                Me.m_PreviousStudyMember_StudyMemberLK = New LKStudyMemberViewModel() With {.LKStudyMemberModel = response.Model}
+                Me.RaisePropertyChanged("PreviousStudyMember_StudyMemberLK")
+                Me.RaisePropertyChanged("PreviousStudyMember_DisplayName")
+                Me.LookupPopulated("PreviousStudyMember_StudyMemberLK")
+
+            End If
+        End If
+
+    End Function
+
+    Public Overrides ReadOnly Property PreviousStudyMember_DisplayName As String
+        Get
+            Return PreviousStudyMember_StudyMemberLK?.DisplayName
+        End Get
+    End Property
+    Public Overrides ReadOnly Property PreviousStudyMember_StudyMemberLK As LKStudyMemberViewModel
+        Get
+            Return Me.m_PreviousStudyMember_StudyMemberLK
+        End Get
+    End Property
+
+#End Region
+
+#Region " Child Collections "
+
+    Public Async Function LoadStudyMemberCollectionsAsync() As Task(Of ServerReplyContext)
+        With Me.ParentCollection
+            ' Study items are held on the parent collection, so all members share them. They are
+            ' loaded once, using the Study of whichever member gets here first.
+            If .StudyItemViewModelCollection Is Nothing Then
+                .StudyItemViewModelCollection = New StudyItemViewModelCollection(Me.ParentCollection.ParentViewModel, Me.ParentCollection.ParentContainerViewModel, Me, True)
+                Dim loadResponse = Await .StudyItemViewModelCollection.GetItemsByStudyAsync(Me.Study)
+                ' If the study items fail to load, this returns early and the member's items are
+                ' not loaded.
+                If Not loadResponse.Success Then
+                    DisplayErrorMessage("LoadAsync Study Items", loadResponse.ErrorContext, Nothing)
+                    Return loadResponse.ToServerReplyContext
+                End If
+            End If
+        End With
+        ' Without refresh, an existing item collection is kept and not reloaded.
+        Dim studyMemberItemResponse = Await Me.LoadStudyMemberItemsAsync
+        If Not studyMemberItemResponse.Success Then
+            DisplayErrorMessage("LoadAsync Study Member Items", studyMemberItemResponse.ErrorContext.Message)
+        Else
+            Me.RaisePropertyChanged("StudyMemberItemViewModelCollection")
+
+        End If
+        ' The caller gets the reply for the member's items, not for the study items.
+        Return studyMemberItemResponse
+
+    End Function
+
+#Region " StudyItems "
+
+#Region " StudyMemberItems "
+
+
+    Public Async Function LoadStudyMemberItemsAsync(Optional refresh As Boolean = False) As Task(Of ServerReplyContext)
+        ' Because Or evaluates both sides, refresh always builds a new collection and discards the
+        ' old one. On failure the new collection stays assigned.
+        If Me.StudyMemberItemViewModelCollection Is Nothing Or refresh Then
+            Me.StudyMemberItemViewModelCollection = New StudyMemberItemViewModelCollection(Me.ParentCollection.ParentUpdateableViewModel, Me.ParentCollection.ParentContainerViewModel, Me, True)
+            Dim loadResponse = Await Me.StudyMemberItemViewModelCollection.GetItemsByStudyMemberAsync(Me.StudyMember)
+            If Not loadResponse.Success Then
+                DisplayErrorMessage("LoadAsync Strudy Items", loadResponse.ErrorContext, Nothing)
+                Return loadResponse
+            Else
+                Me.RaisePropertyChanged("StudyMemberItemViewModelCollection")
+                ' The totals are raised along with the items, so bound totals are read again after
+                ' the items load.
+                Me.RaisePropertyChanged("TotalCharge_Formatted")
+                Me.RaisePropertyChanged("TotalDiscount_Formatted")
+            End If
+            Return loadResponse
+        Else
+            ' A new reply is returned when nothing was loaded.
+            Return New ServerReplyContext
+        End If
+
+    End Function
+
+#End Region
+
+    Public Async Function LoadWebLinksAsync() As Task(Of ServerReplyContext)
+
+        ' Notice links are loaded only once, and Debtor must have a value. They are found by link
+        ' type and debtor, not by this member's ID.
+        If Me.WebLinkViewModelCollection Is Nothing Then
+            Me.WebLinkViewModelCollection = New WebLinkViewModelCollection(Me.ParentCollection.ParentUpdateableViewModel, Me.ParentCollection.ParentContainerViewModel, Me, True)
+            Dim loadResponse = Await Me.WebLinkViewModelCollection.GetItemsByWebLinkTypeWebLinkKeyAsync(100001, Me.Debtor.Value)
+            If Not loadResponse.Success Then
+                DisplayErrorMessage("LoadAsync Web Links", loadResponse.ErrorContext, Nothing)
+                Return loadResponse
+            Else
+                ' After loading, the first link becomes the current record.
+                Me.WebLinkViewModelCollection.RefreshCollectionList(DataEnums.SetCurrentRecordEnum.First)
+            End If
+            Return loadResponse
+        Else
+            Return New ServerReplyContext
+        End If
+
+    End Function
+
+#End Region
+
+#End Region
+
+#Region " Properties "
+
+    Public Overrides Async Function SaveDataAsync() As Task(Of ServerReplyContext)
+        Return Await MyBase.SaveDataAsync
+    End Function
+
+    Public Async Function SaveStudyMemberAsync() As Task
+        ' Unmodified members are not sent to the server. A failed save is shown to the user and
+        ' not returned to the caller.
+        If Me.Modified Then
+            Dim response As ServerReplyContext = Await Me.SaveDataAsync
+            If Not response.Success Then
+                DisplayErrorMessage("Save Study Member", response.ErrorContext, Nothing)
+            End If
+        End If
+    End Function
+
+
+#End Region
+
+#Region " Properties and Methods "
+    Private m_ItemModel As StudyItemModel
+
+    Public ReadOnly Property Item As StudyItemModel
+        Get
+            Return m_ItemModel
+        End Get
+    End Property
+    Public ReadOnly Property Item_DisplayName As String
+        Get
+            Return Me.Item?.DisplayName
+        End Get
+    End Property
+
+
+    Private m_OnHandCount As Integer
+    Private m_SellDate As Date
+    Private m_SellPrice As Decimal
+    Private m_WebLinkViewModelCollection As Tortenix.Xperios.ViewModels.WebLinkViewModelCollection
+
+    Public Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
+        If Me.ItemModel Is Nothing Then
+            Dim response = Await EnsureItemLoadedAsync()
+            If response.Success Then
+                Await Me.ParentCollection.LoadLookupsAsync
+
+            End If
+            Return response
+        Else
+            Return New ServerReplyContext
+        End If
+    End Function
+
+#End Region
+
+#Region " ITaskPanelViewModel "
+
+    ''' <summary>
+    ''' Saves from the task panel come here. This returns a new reply and writes nothing, so the
+    ''' member is persisted only through SaveStudyMemberAsync or SaveDataAsync.
+    ''' </summary>
+    Private Async Function TaskPanelSaveDataAsync() As Task(Of ServerReplyContext) Implements ITaskPanelViewModel.SaveDataAsync
+        Return Await Task.FromResult(New ServerReplyContext)
+    End Function
+
+#End Region
+
+End Class

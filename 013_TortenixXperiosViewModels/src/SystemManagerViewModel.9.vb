@@ -1,0 +1,4 @@
+Partial Public Class SystemManagerViewModel
+    Inherits DialogViewModel
+
+End Class

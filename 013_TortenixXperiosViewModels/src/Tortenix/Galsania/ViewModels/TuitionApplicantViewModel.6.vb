@@ -1,0 +1,979 @@
+Imports Tortenix.Xperios.ViewModels
+Imports System.ComponentModel
+Imports Tortenix.Core
+Imports Tortenix.Core.ViewModels
+Imports Tortenix.Galsania.Models
+Imports Tortenix.Galsania.Shared.ViewModels
+
+Namespace Global.Tortenix.Galsania.ViewModels
+
+Partial Public Class TuitionApplicantViewModel
+    Inherits PupilActivityViewModel
+
+    ''' <summary>
+    ''' Every *_Visible property follows this rule. An explicit Hide or Show from
+    ''' UserCodeCheckVisibility wins. UseDefault shows the field in every mode except View, where it
+    ''' hides the field when it is empty. Any other result hides it.
+    ''' </summary>
+    Public Overrides ReadOnly Property Subsidy_Visible() As Boolean
+        Get
+            Dim m_Visible As Boolean
+            Select Case UserCodeCheckVisibility("Subsidy")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
+                    m_Visible = False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
+                    m_Visible = True
+                Case TortenixCoreEnums.CheckVisibilityEnum.UseDefault
+                    ' Only View mode hides an unset Subsidy; every other view mode shows it so
+                    ' that a value can be entered.
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
+                        If Subsidy.HasValue = False Then
+                            m_Visible = False
+                        Else
+                            m_Visible = True
+                        End If
+                    Else
+                        m_Visible = True
+                    End If
+                Case Else
+                    m_Visible = False
+            End Select
+            Return m_Visible
+        End Get
+    End Property
+
+    Public Overrides ReadOnly Property Subsidy_ToolTip() As String
+        Get
+            ' Only a user-defined tooltip is used; there is no built-in default text.
+            Dim m_ToolTip As String = UserDefinedToolTip("Subsidy")
+            ' If UserDefinedToolTip returns Nothing, VB treats Nothing = "" as True and this
+            ' assignment turns it into an empty string. Callers therefore get "" rather than
+            ' Nothing when no tooltip is defined.
+            If m_ToolTip = "" Then
+                m_ToolTip = ""
+            End If
+            Return m_ToolTip
+        End Get
+    End Property
+
+    Public ReadOnly Property SubsidyAmt_Formatted() As String
+        Get
+            Dim m_Formatted As String = ""
+            ' A user-supplied format takes precedence whenever this call returns True.
+            If UserGetFormattedValue("SubsidyAmt", m_Formatted) = False Then
+                ' Falls back to the current culture's currency format. For example, 1250.5 shows
+                ' as "$1,250.50" under en-US, and the design-mode value 1 shows as "$1.00".
+                m_Formatted = String.Format("{0:c}", SubsidyAmt)
+            End If
+            Return m_Formatted
+        End Get
+    End Property
+
+    Public Overrides Property SubsidyAmt() As Decimal
+        Get
+            Dim m_Value As Decimal
+            ' Source order matters: design mode comes first, then the record's own ItemModel, then
+            ' the lookup view model, and otherwise 0. ItemModel wins whenever both are present.
+            If Bootstrapper.IsDesignMode = True Then
+                m_Value = 1D
+            ElseIf Me.ItemModel IsNot Nothing Then
+                m_Value = Me.ItemModel.SubsidyAmt
+            ElseIf Me.LKTuitionApplicantViewModel IsNot Nothing Then
+                m_Value = Me.LKTuitionApplicantViewModel.GetValue(Of Decimal)("SubsidyAmt")
+            Else
+                m_Value = 0D
+            End If
+            Return m_Value
+        End Get
+        Set(value As Decimal)
+            ' Writes go only to ItemModel. When the view is backed only by
+            ' LKTuitionApplicantViewModel, the assignment is dropped and no change is recorded.
+            If Me.ItemModel IsNot Nothing Then
+                ' The old value is taken first so that PropertyModified receives what was stored
+                ' before this set.
+                Dim m_OldValue As Decimal = Me.ItemModel.SubsidyAmt
+                If ChangePropertyValue(Me.ItemModel.SubsidyAmt, value, "SubsidyAmt") = True Then
+                    ' SubsidyAmt_Formatted is raised with the amount because it is computed from
+                    ' SubsidyAmt and has no setter of its own.
+                    RaisePropertyChanged("SubsidyAmt")
+                    RaisePropertyChanged("SubsidyAmt_Formatted")
+                End If
+                ' These flags are set whenever ItemModel exists, even when ChangePropertyValue
+                ' reported no change. Re-entering the same amount still marks the record, its
+                ' parent collection (when attached) and this view model as modified.
+                Me.ItemModel.MarkAsModified()
+                If Me.Attached = True Then Me.ParentCollection.Modified = True
+                Me.Modified = True
+                PropertyModified(Of Decimal)("SubsidyAmt", m_OldValue, True)
+            End If
+        End Set
+    End Property
+
+    Public Overrides ReadOnly Property SubsidyAmt_Label() As String
+        Get
+            Dim m_Label As String = ""
+            ' A user-defined label wins. Otherwise the language table is looked up by property
+            ' name, with the given English text as fallback.
+            If UserGetLabelDsc("SubsidyAmt", m_Label) = False Then
+                m_Label = GalsaniaLanguage.GetLanguageString("SubsidyAmt", "Subsidy Amt")
+            End If
+            Return m_Label
+        End Get
+    End Property
+
+    Public Overrides ReadOnly Property SubsidyAmt_Visible() As Boolean
+        Get
+            Dim m_Visible As Boolean
+            Select Case UserCodeCheckVisibility("SubsidyAmt")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
+                    m_Visible = False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
+                    m_Visible = True
+                Case TortenixCoreEnums.CheckVisibilityEnum.UseDefault
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
+                        ' With neither ItemModel nor the lookup the amount reads 0, so in View
+                        ' mode the field is hidden just as it is for a real zero subsidy.
+                        If SubsidyAmt = 0D Then
+                            m_Visible = False
+                        Else
+                            m_Visible = True
+                        End If
+                    Else
+                        m_Visible = True
+                    End If
+                Case Else
+                    m_Visible = False
+            End Select
+            Return m_Visible
+        End Get
+    End Property
+
+    Public Overrides ReadOnly Property SubsidyAmt_ToolTip() As String
+        Get
+            Dim m_ToolTip As String = UserDefinedToolTip("SubsidyAmt")
+            If m_ToolTip = "" Then
+                m_ToolTip = ""
+            End If
+            Return m_ToolTip
+        End Get
+    End Property
+
+    Public Overrides Property Tags() As String
+        Get
+            Dim m_Value As String
+            ' Design mode shows placeholder text so the field is not blank on a design surface.
+            If Bootstrapper.IsDesignMode = True Then
+                m_Value = "(Tags Value)"
+            ElseIf Me.ItemModel IsNot Nothing Then
+                m_Value = Me.ItemModel.Tags
+            ElseIf Me.LKTuitionApplicantViewModel IsNot Nothing Then
+                m_Value = Me.LKTuitionApplicantViewModel.GetValue(Of String)("Tags")
+            Else
+                ' With no source at all this is Nothing rather than "", and Tags_Visible treats
+                ' the two alike.
+                m_Value = Nothing
+            End If
+            Return m_Value
+        End Get
+        Set(value As String)
+            ' Assigning Nothing is ignored entirely: the stored tags stay unchanged and nothing is
+            ' marked modified. An empty string is accepted and stored.
+            If value IsNot Nothing AndAlso Me.ItemModel IsNot Nothing Then
+                Dim m_OldValue As String = Me.ItemModel.Tags
+                If ChangePropertyValue(Me.ItemModel.Tags, value, "Tags") = True Then
+                    RaisePropertyChanged("Tags")
+                End If
+                Me.ItemModel.MarkAsModified()
+                If Me.Attached = True Then Me.ParentCollection.Modified = True
+                Me.Modified = True
+                PropertyModified(Of String)("Tags", m_OldValue, True)
+            End If
+        End Set
+    End Property
+
+    Public Overrides ReadOnly Property Tags_Label() As String
+        Get
+            Dim m_Label As String = ""
+            If UserGetLabelDsc("Tags", m_Label) = False Then
+                m_Label = GalsaniaLanguage.GetLanguageString("Tags", "Tags")
+            End If
+            Return m_Label
+        End Get
+    End Property
+
+    Public Overrides ReadOnly Property Tags_Visible() As Boolean
+        Get
+            Dim m_Visible As Boolean
+            Select Case UserCodeCheckVisibility("Tags")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
+                    m_Visible = False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
+                    m_Visible = True
+                Case TortenixCoreEnums.CheckVisibilityEnum.UseDefault
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
+                        ' VB string equality treats Nothing as equal to "", so in View mode Tags
+                        ' that are Nothing and Tags that are empty are both hidden.
+                        If Tags = "" Then
+                            m_Visible = False
+                        Else
+                            m_Visible = True
+                        End If
+                    Else
+                        m_Visible = True
+                    End If
+                Case Else
+                    m_Visible = False
+            End Select
+            Return m_Visible
+        End Get
+    End Property
+
+    Public Overrides ReadOnly Property Tags_ToolTip() As String
+        Get
+            Dim m_ToolTip As String = UserDefinedToolTip("Tags")
+            If m_ToolTip = "" Then
+                m_ToolTip = ""
+            End If
+            Return m_ToolTip
+        End Get
+    End Property
+
+    Public Overrides Property TeacherID() As Guid?
+        Get
+            Dim m_Value As Guid?
+            If Bootstrapper.IsDesignMode = True Then
+                m_Value = Guid.Parse("00000000-0000-0000-0000-000000000000")
+            ElseIf Me.ItemModel IsNot Nothing Then
+                If Me.ItemModel.TeacherID.HasValue = True Then
+                    m_Value = Me.ItemModel.TeacherID
+                Else
+                    m_Value = Nothing
+                End If
+            ElseIf Me.LKTuitionApplicantViewModel IsNot Nothing Then
+                m_Value = Me.LKTuitionApplicantViewModel.GetValue(Of Guid?)("TeacherID")
+            Else
+                ' With no source at all the ID is Nothing, which the visibility rule treats as
+                ' empty.
+                m_Value = Nothing
+            End If
+            Return m_Value
+        End Get
+        Set(value As Guid?)
+            If Me.ItemModel IsNot Nothing Then
+                Dim m_OldValue As Guid? = Me.ItemModel.TeacherID
+                ' TeacherID_Visible is raised with the ID because in View mode visibility depends
+                ' on TeacherID.HasValue.
+                If ChangePropertyValue(Me.ItemModel.TeacherID, value, "TeacherID") = True Then
+                    RaisePropertyChanged("TeacherID")
+                    RaisePropertyChanged("TeacherID_Visible")
+                    RaisePropertyChanged("TeacherID_TeacherIDLK")
+                End If
+                Me.ItemModel.MarkAsModified()
+                If Me.Attached = True Then Me.ParentCollection.Modified = True
+                Me.Modified = True
+                PropertyModified(Of Guid?)("TeacherID", m_OldValue, True)
+            End If
+        End Set
+    End Property
+
+    Public Overrides ReadOnly Property TeacherID_Label() As String
+        Get
+            Dim m_Label As String = ""
+            If UserGetLabelDsc("TeacherID", m_Label) = False Then
+                m_Label = GalsaniaLanguage.GetLanguageString("TeacherID", "Teacher ID")
+            End If
+            Return m_Label
+        End Get
+    End Property
+
+    Public Overrides Property TeacherID_IsChecked() As Boolean
+        Get
+            ' Derived from TeacherID, so any change to the ID also changes this value.
+            Return TeacherID.HasValue
+        End Get
+        Set(value As Boolean)
+            Dim m_OldChecked As Boolean = TeacherID.HasValue
+            ' Unchecking clears TeacherID through its own setter, which records that change
+            ' separately. The checked state has no storage of its own and is always read back from
+            ' TeacherID.HasValue.
+            If value = False Then
+                TeacherID = Nothing
+            ElseIf AvailableTeacherLK.Count = 0 Then
+                DisplayMessage("Select " & TeacherID_Label, "No 'Teachers' found. Please close this form and define at least one 'Teacher' in order to select this option")
+            Else
+                ' Checking the box with teachers available picks the first entry of
+                ' AvailableTeacherLK, so the stored teacher depends on that list's order. The user
+                ' can change it afterwards through the lookup.
+                TeacherID_TeacherLK = AvailableTeacherLK(0)
+                RaisePropertyChanged("TeacherID_TeacherLK")
+            End If
+            RaisePropertyChanged("TeacherID_IsChecked")
+            RaisePropertyChanged("TeacherID_Visible")
+            ' Logged with the checked state from before this set, even when the teacher list was
+            ' empty and nothing was stored.
+            PropertyModified(Of Boolean)("TeacherID_IsChecked", m_OldChecked, True)
+        End Set
+    End Property
+
+    Public Overrides ReadOnly Property TeacherID_Visible() As Boolean
+        Get
+            Dim m_Visible As Boolean
+            Select Case UserCodeCheckVisibility("TeacherID")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
+                    m_Visible = False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
+                    m_Visible = True
+                Case TortenixCoreEnums.CheckVisibilityEnum.UseDefault
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
+                        If TeacherID.HasValue = False Then
+                            m_Visible = False
+                        Else
+                            m_Visible = True
+                        End If
+                    Else
+                        m_Visible = True
+                    End If
+                Case Else
+                    m_Visible = False
+            End Select
+            Return m_Visible
+        End Get
+    End Property
+
+    Public Overrides ReadOnly Property TeacherID_ToolTip() As String
+        Get
+            Dim m_ToolTip As String = UserDefinedToolTip("TeacherID")
+            If m_ToolTip = "" Then
+                m_ToolTip = ""
+            End If
+            Return m_ToolTip
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Term ID getters use the same source order as SubsidyAmt. An ItemModel ID without a value
+    ''' comes back as Nothing.
+    ''' </summary>
+    Public Overrides Property Term1InvoiceLineID() As Guid?
+        Get
+            Dim m_Value As Guid?
+            If Bootstrapper.IsDesignMode = True Then
+                m_Value = Guid.Parse("00000000-0000-0000-0000-000000000000")
+            ElseIf Me.ItemModel IsNot Nothing Then
+                If Me.ItemModel.Term1InvoiceLineID.HasValue = True Then
+                    m_Value = Me.ItemModel.Term1InvoiceLineID
+                Else
+                    m_Value = Nothing
+                End If
+            ElseIf Me.LKTuitionApplicantViewModel IsNot Nothing Then
+                m_Value = Me.LKTuitionApplicantViewModel.GetValue(Of Guid?)("Term1InvoiceLineID")
+            Else
+                m_Value = Nothing
+            End If
+            Return m_Value
+        End Get
+        Set(value As Guid?)
+            ' Like the other setters, this writes only through ItemModel. It marks the record
+            ' modified even when the ID is unchanged.
+            If Me.ItemModel IsNot Nothing Then
+                Dim m_OldValue As Guid? = Me.ItemModel.Term1InvoiceLineID
+                If ChangePropertyValue(Me.ItemModel.Term1InvoiceLineID, value, "Term1InvoiceLineID") = True Then
+                    RaisePropertyChanged("Term1InvoiceLineID")
+                    ' Visibility is raised with the ID because in View mode it depends on
+                    ' Term1InvoiceLineID.HasValue.
+                    RaisePropertyChanged("Term1InvoiceLineID_Visible")
+                    RaisePropertyChanged("Term1InvoiceLineID_Term1InvoiceLineIDLK")
+                End If
+                Me.ItemModel.MarkAsModified()
+                If Me.Attached = True Then Me.ParentCollection.Modified = True
+                Me.Modified = True
+                PropertyModified(Of Guid?)("Term1InvoiceLineID", m_OldValue, True)
+            End If
+        End Set
+    End Property
+
+    Public Overrides ReadOnly Property Term1InvoiceLineID_Label() As String
+        Get
+            Dim m_Label As String = ""
+            If UserGetLabelDsc("Term1InvoiceLineID", m_Label) = False Then
+                m_Label = GalsaniaLanguage.GetLanguageString("Term1InvoiceLineID", "Term 1Invoice Line ID")
+            End If
+            Return m_Label
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Derived from Term1InvoiceLineID.HasValue; it has no storage of its own.
+    ''' </summary>
+    Public Overrides Property Term1InvoiceLineID_IsChecked() As Boolean
+        Get
+            Return Term1InvoiceLineID.HasValue
+        End Get
+        Set(value As Boolean)
+            Dim m_OldChecked As Boolean = Term1InvoiceLineID.HasValue
+            ' Only unchecking changes the stored line. Checking leaves Term1InvoiceLineID as it
+            ' is.
+            If value = False Then
+                Term1InvoiceLineID = Nothing
+            End If
+            RaisePropertyChanged("Term1InvoiceLineID_IsChecked")
+            RaisePropertyChanged("Term1InvoiceLineID_Visible")
+            PropertyModified(Of Boolean)("Term1InvoiceLineID_IsChecked", m_OldChecked, True)
+        End Set
+    End Property
+
+    Public Overrides ReadOnly Property Term1InvoiceLineID_Visible() As Boolean
+        Get
+            Dim m_Visible As Boolean
+            Select Case UserCodeCheckVisibility("Term1InvoiceLineID")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
+                    m_Visible = False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
+                    m_Visible = True
+                Case TortenixCoreEnums.CheckVisibilityEnum.UseDefault
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
+                        If Term1InvoiceLineID.HasValue = False Then
+                            m_Visible = False
+                        Else
+                            m_Visible = True
+                        End If
+                    Else
+                        m_Visible = True
+                    End If
+                Case Else
+                    m_Visible = False
+            End Select
+            Return m_Visible
+        End Get
+    End Property
+
+    Public Overrides ReadOnly Property Term1InvoiceLineID_ToolTip() As String
+        Get
+            Dim m_ToolTip As String = UserDefinedToolTip("Term1InvoiceLineID")
+            If m_ToolTip = "" Then
+                m_ToolTip = ""
+            End If
+            Return m_ToolTip
+        End Get
+    End Property
+
+    Public Overrides Property Term2InvoiceLineID() As Guid?
+        Get
+            Dim m_Value As Guid?
+            If Bootstrapper.IsDesignMode = True Then
+                m_Value = Guid.Parse("00000000-0000-0000-0000-000000000000")
+            ElseIf Me.ItemModel IsNot Nothing Then
+                If Me.ItemModel.Term2InvoiceLineID.HasValue = True Then
+                    m_Value = Me.ItemModel.Term2InvoiceLineID
+                Else
+                    m_Value = Nothing
+                End If
+            ElseIf Me.LKTuitionApplicantViewModel IsNot Nothing Then
+                m_Value = Me.LKTuitionApplicantViewModel.GetValue(Of Guid?)("Term2InvoiceLineID")
+            Else
+                m_Value = Nothing
+            End If
+            Return m_Value
+        End Get
+        Set(value As Guid?)
+            If Me.ItemModel IsNot Nothing Then
+                Dim m_OldValue As Guid? = Me.ItemModel.Term2InvoiceLineID
+                If ChangePropertyValue(Me.ItemModel.Term2InvoiceLineID, value, "Term2InvoiceLineID") = True Then
+                    RaisePropertyChanged("Term2InvoiceLineID")
+                    RaisePropertyChanged("Term2InvoiceLineID_Visible")
+                End If
+                Me.ItemModel.MarkAsModified()
+                If Me.Attached = True Then Me.ParentCollection.Modified = True
+                Me.Modified = True
+                PropertyModified(Of Guid?)("Term2InvoiceLineID", m_OldValue, True)
+            End If
+        End Set
+    End Property
+
+    Public Overrides ReadOnly Property Term2InvoiceLineID_Label() As String
+        Get
+            Dim m_Label As String = ""
+            If UserGetLabelDsc("Term2InvoiceLineID", m_Label) = False Then
+                m_Label = GalsaniaLanguage.GetLanguageString("Term2InvoiceLineID", "Term 2Invoice Line ID")
+            End If
+            Return m_Label
+        End Get
+    End Property
+
+    Public Overrides Property Term2InvoiceLineID_IsChecked() As Boolean
+        Get
+            Return Term2InvoiceLineID.HasValue
+        End Get
+        Set(value As Boolean)
+            Dim m_OldChecked As Boolean = Term2InvoiceLineID.HasValue
+            If value = False Then
+                Term2InvoiceLineID = Nothing
+            Else
+                Term2InvoiceLineID = Nothing
+            End If
+            RaisePropertyChanged("Term2InvoiceLineID_IsChecked")
+            RaisePropertyChanged("Term2InvoiceLineID_Visible")
+            PropertyModified(Of Boolean)("Term2InvoiceLineID_IsChecked", m_OldChecked, True)
+        End Set
+    End Property
+
+    Public Overrides ReadOnly Property Term2InvoiceLineID_Visible() As Boolean
+        Get
+            Dim m_Visible As Boolean
+            Select Case UserCodeCheckVisibility("Term2InvoiceLineID")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
+                    m_Visible = False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
+                    m_Visible = True
+                Case TortenixCoreEnums.CheckVisibilityEnum.UseDefault
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
+                        If Term2InvoiceLineID.HasValue = False Then
+                            m_Visible = False
+                        Else
+                            m_Visible = True
+                        End If
+                    Else
+                        m_Visible = True
+                    End If
+                Case Else
+                    m_Visible = False
+            End Select
+            Return m_Visible
+        End Get
+    End Property
+
+    Public Overrides ReadOnly Property Term2InvoiceLineID_ToolTip() As String
+        Get
+            Dim m_ToolTip As String = UserDefinedToolTip("Term2InvoiceLineID")
+            If m_ToolTip = "" Then
+                m_ToolTip = ""
+            End If
+            Return m_ToolTip
+        End Get
+    End Property
+
+    Public Overrides Property Term3InvoiceLineID() As Guid?
+        Get
+            Dim m_Value As Guid?
+            If Bootstrapper.IsDesignMode = True Then
+                m_Value = Guid.Parse("00000000-0000-0000-0000-000000000000")
+            ElseIf Me.ItemModel IsNot Nothing Then
+                If Me.ItemModel.Term3InvoiceLineID.HasValue = True Then
+                    m_Value = Me.ItemModel.Term3InvoiceLineID
+                Else
+                    m_Value = Nothing
+                End If
+            ElseIf Me.LKTuitionApplicantViewModel IsNot Nothing Then
+                m_Value = Me.LKTuitionApplicantViewModel.GetValue(Of Guid?)("Term3InvoiceLineID")
+            Else
+                m_Value = Nothing
+            End If
+            Return m_Value
+        End Get
+        Set(value As Guid?)
+            If Me.ItemModel IsNot Nothing Then
+                Dim m_OldValue As Guid? = Me.ItemModel.Term3InvoiceLineID
+                If ChangePropertyValue(Me.ItemModel.Term3InvoiceLineID, value, "Term3InvoiceLineID") = True Then
+                    RaisePropertyChanged("Term3InvoiceLineID")
+                    RaisePropertyChanged("Term3InvoiceLineID_Visible")
+                End If
+                Me.ItemModel.MarkAsModified()
+                If Me.Attached = True Then Me.ParentCollection.Modified = True
+                Me.Modified = True
+                PropertyModified(Of Guid?)("Term3InvoiceLineID", m_OldValue, True)
+            End If
+        End Set
+    End Property
+
+    Public Overrides ReadOnly Property Term3InvoiceLineID_Label() As String
+        Get
+            Dim m_Label As String = ""
+            If UserGetLabelDsc("Term3InvoiceLineID", m_Label) = False Then
+                m_Label = GalsaniaLanguage.GetLanguageString("Term3InvoiceLineID", "Term 3Invoice Line ID")
+            End If
+            Return m_Label
+        End Get
+    End Property
+
+    Public Overrides Property Term3InvoiceLineID_IsChecked() As Boolean
+        Get
+            Return Term3InvoiceLineID.HasValue
+        End Get
+        Set(value As Boolean)
+            Dim m_OldChecked As Boolean = Term3InvoiceLineID.HasValue
+            If value = False Then
+                Term3InvoiceLineID = Nothing
+            Else
+                Term3InvoiceLineID = Nothing
+            End If
+            RaisePropertyChanged("Term3InvoiceLineID_IsChecked")
+            RaisePropertyChanged("Term3InvoiceLineID_Visible")
+            PropertyModified(Of Boolean)("Term3InvoiceLineID_IsChecked", m_OldChecked, True)
+        End Set
+    End Property
+
+    Public Overrides ReadOnly Property Term3InvoiceLineID_Visible() As Boolean
+        Get
+            Dim m_Visible As Boolean
+            Select Case UserCodeCheckVisibility("Term3InvoiceLineID")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
+                    m_Visible = False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
+                    m_Visible = True
+                Case TortenixCoreEnums.CheckVisibilityEnum.UseDefault
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
+                        If Term3InvoiceLineID.HasValue = False Then
+                            m_Visible = False
+                        Else
+                            m_Visible = True
+                        End If
+                    Else
+                        m_Visible = True
+                    End If
+                Case Else
+                    m_Visible = False
+            End Select
+            Return m_Visible
+        End Get
+    End Property
+
+    Public Overrides ReadOnly Property Term3InvoiceLineID_ToolTip() As String
+        Get
+            Dim m_ToolTip As String = UserDefinedToolTip("Term3InvoiceLineID")
+            If m_ToolTip = "" Then
+                m_ToolTip = ""
+            End If
+            Return m_ToolTip
+        End Get
+    End Property
+
+    Public Overrides Property Term4InvoiceLineID() As Guid?
+        Get
+            Dim m_Value As Guid?
+            If Bootstrapper.IsDesignMode = True Then
+                m_Value = Guid.Parse("00000000-0000-0000-0000-000000000000")
+            ElseIf Me.ItemModel IsNot Nothing Then
+                If Me.ItemModel.Term4InvoiceLineID.HasValue = True Then
+                    m_Value = Me.ItemModel.Term4InvoiceLineID
+                Else
+                    m_Value = Nothing
+                End If
+            ElseIf Me.LKTuitionApplicantViewModel IsNot Nothing Then
+                m_Value = Me.LKTuitionApplicantViewModel.GetValue(Of Guid?)("Term4InvoiceLineID")
+            Else
+                m_Value = Nothing
+            End If
+            Return m_Value
+        End Get
+        Set(value As Guid?)
+            If Me.ItemModel IsNot Nothing Then
+                Dim m_OldValue As Guid? = Me.ItemModel.Term4InvoiceLineID
+                If ChangePropertyValue(Me.ItemModel.Term4InvoiceLineID, value, "Term4InvoiceLineID") = True Then
+                    RaisePropertyChanged("Term4InvoiceLineID")
+                    RaisePropertyChanged("Term4InvoiceLineID_Visible")
+                End If
+                Me.ItemModel.MarkAsModified()
+                If Me.Attached = True Then Me.ParentCollection.Modified = True
+                Me.Modified = True
+                PropertyModified(Of Guid?)("Term4InvoiceLineID", m_OldValue, True)
+            End If
+        End Set
+    End Property
+
+    Public Overrides ReadOnly Property Term4InvoiceLineID_Label() As String
+        Get
+            Dim m_Label As String = ""
+            If UserGetLabelDsc("Term4InvoiceLineID", m_Label) = False Then
+                m_Label = GalsaniaLanguage.GetLanguageString("Term4InvoiceLineID", "Term 4Invoice Line ID")
+            End If
+            Return m_Label
+        End Get
+    End Property
+
+    Public Overrides Property Term4InvoiceLineID_IsChecked() As Boolean
+        Get
+            Return Term4InvoiceLineID.HasValue
+        End Get
+        Set(value As Boolean)
+            Dim m_OldChecked As Boolean = Term4InvoiceLineID.HasValue
+            If value = False Then
+                Term4InvoiceLineID = Nothing
+            Else
+                Term4InvoiceLineID = Nothing
+            End If
+            RaisePropertyChanged("Term4InvoiceLineID_IsChecked")
+            RaisePropertyChanged("Term4InvoiceLineID_Visible")
+            PropertyModified(Of Boolean)("Term4InvoiceLineID_IsChecked", m_OldChecked, True)
+        End Set
+    End Property
+
+
+    ''' <summary>
+    ''' Exposes the applicant's teacher as a lookup item for the picker. It is read from the
+    ''' record's CoreTeacher when ItemModel exists and otherwise from the lookup view model. It is
+    ''' Nothing when neither has a teacher.
+    ''' </summary>
+    <LookupProperty(Lookup:="") _
+    >
+    Public Overrides Property TeacherID_TeacherLK() As TeacherViewModel
+        Get
+            Dim m_LK As TeacherViewModel
+            ' Design surfaces get an empty TeacherViewModel instead of Nothing, so bindings have
+            ' an object to read.
+            If IsDesignMode = True Then
+                Return New TeacherViewModel
+            End If
+
+            If ItemModel IsNot Nothing Then
+                Dim x As TeacherModel = CType(Me.ItemModel, TuitionApplicantModel).CoreTeacher
+                ' An ItemModel without a loaded teacher yields Nothing; the lookup view model is
+                ' not consulted in that case.
+                If x IsNot Nothing Then
+                    ' The lookup item is keyed on the teacher's ID and displays TeacherName.
+                    m_LK = CType(Me.CreateLookupItem(Of TeacherViewModel)(x, TeacherModel.IDProperty, TeacherModel.TeacherNameProperty), TeacherViewModel)
+                End If
+
+                'THIS FULLY EMPOWERS 'LAZY LOADING'
+            ElseIf CType(Me.LKTuitionApplicantViewModel, ModelViewModel) IsNot Nothing Then
+                'use the underlying lookup
+                m_LK = Me.LKTuitionApplicantViewModel.TeacherID_TeacherLK
+                ChangePropertyValue(m_LK, Me.LKTuitionApplicantViewModel.TeacherID_TeacherLK, NameOf(TeacherID_TeacherLK))
+            End If
+
+            Return m_LK
+
+        End Get
+        Set(value As TeacherViewModel)
+            If Me.ItemModel IsNot Nothing Then
+                ' The old model is captured before the assignment below replaces CoreTeacher, so
+                ' PropertyModified can report the previous teacher.
+                Dim m_OldLKModel As TeacherModel = CType(Me.ItemModel, TuitionApplicantModel).CoreTeacher
+                Dim m_OldLKID As Guid? = TeacherID
+                ' The record holds the teacher's underlying model, not the view model, and Nothing
+                ' clears the teacher.
+                CType(Me.ItemModel, TuitionApplicantModel).CoreTeacher = If(value Is Nothing, Nothing, value.ItemModel)
+                If ChangePropertyValue(CType(Me.ItemModel, TuitionApplicantModel).CoreTeacher, value?.ItemModel, NameOf(TeacherID_TeacherLK)) = True Then
+                    ' TeacherID and its visibility are raised along with the lookup so that
+                    ' bindings on the ID re-read after the teacher object changes.
+                    RaisePropertyChanged(NameOf(TeacherID))
+                    RaisePropertyChanged(NameOf(TeacherID_Visible))
+                    RaisePropertyChanged(NameOf(TeacherID_TeacherLK))
+                End If
+                Me.ItemModel.MarkAsModified()
+                If Me.Attached = True Then Me.ParentCollection.Modified = True
+                Me.Modified = True
+                ' The change is logged with the old and new model objects rather than with their
+                ' IDs.
+                PropertyModified(m_OldLKModel, CType(Me.ItemModel, TuitionApplicantModel).CoreTeacher, NameOf(TeacherID_TeacherLK))
+            End If
+        End Set
+    End Property
+
+
+    ''' <summary>
+    ''' Follows the same pattern as TeacherID_TeacherLK, over CoreTerm1InvoiceLine, displaying
+    ''' Term1InvoiceLineName.
+    ''' </summary>
+    <LookupProperty(Lookup:="") _
+     >
+    Public Overrides Property Term1InvoiceLineID_Term1InvoiceLineIDLK() As Term1InvoiceLineViewModel
+        Get
+            Dim m_LK As Term1InvoiceLineViewModel
+            If IsDesignMode = True Then
+                Return New Term1InvoiceLineViewModel
+            End If
+
+            If ItemModel IsNot Nothing Then
+                Dim x As Term1InvoiceLineModel = CType(Me.ItemModel, TuitionApplicantModel).CoreTerm1InvoiceLine
+                ' An ItemModel without a loaded term 1 line yields Nothing, and the lookup view
+                ' model is not consulted.
+                If x IsNot Nothing Then
+                    m_LK = CType(Me.CreateLookupItem(Of Term1InvoiceLineViewModel)(x, Term1InvoiceLineModel.IDProperty, Term1InvoiceLineModel.Term1InvoiceLineNameProperty), Term1InvoiceLineViewModel)
+                End If
+
+                'THIS FULLY EMPOWERS 'LAZY LOADING'
+            ElseIf CType(Me.LKTuitionApplicantViewModel, ModelViewModel) IsNot Nothing Then
+                'use the underlying lookup
+                m_LK = Me.LKTuitionApplicantViewModel.Term1InvoiceLineID_Term1InvoiceLineIDLK
+                ChangePropertyValue(m_LK, Me.LKTuitionApplicantViewModel.Term1InvoiceLineID_Term1InvoiceLineIDLK, NameOf(Term1InvoiceLineID_Term1InvoiceLineIDLK))
+            End If
+
+            Return m_LK
+
+        End Get
+        Set(value As Term1InvoiceLineViewModel)
+            If Me.ItemModel IsNot Nothing Then
+                ' Captured before CoreTerm1InvoiceLine is overwritten below, so the previous line
+                ' reaches PropertyModified.
+                Dim m_OldLKModel As Term1InvoiceLineModel = CType(Me.ItemModel, TuitionApplicantModel).CoreTerm1InvoiceLine
+                Dim m_OldLKID As Guid? = Term1InvoiceLineID
+                ' The record stores the invoice line model, not the view model, and Nothing clears
+                ' it.
+                CType(Me.ItemModel, TuitionApplicantModel).CoreTerm1InvoiceLine = If(value Is Nothing, Nothing, value.ItemModel)
+                If ChangePropertyValue(CType(Me.ItemModel, TuitionApplicantModel).CoreTerm1InvoiceLine, value?.ItemModel, NameOf(Term1InvoiceLineID_Term1InvoiceLineIDLK)) = True Then
+                    RaisePropertyChanged(NameOf(Term1InvoiceLineID))
+                    RaisePropertyChanged(NameOf(Term1InvoiceLineID_Visible))
+                    RaisePropertyChanged(NameOf(Term1InvoiceLineID_Term1InvoiceLineIDLK))
+                End If
+                Me.ItemModel.MarkAsModified()
+                If Me.Attached = True Then Me.ParentCollection.Modified = True
+                Me.Modified = True
+                PropertyModified(m_OldLKModel, CType(Me.ItemModel, TuitionApplicantModel).CoreTerm1InvoiceLine, NameOf(Term1InvoiceLineID_Term1InvoiceLineIDLK))
+            End If
+        End Set
+    End Property
+
+
+    ''' <summary>
+    ''' Follows the same pattern as TeacherID_TeacherLK, over CoreTerm2InvoiceLine, displaying
+    ''' Term2InvoiceLineName.
+    ''' </summary>
+    <LookupProperty(Lookup:="") _
+     >
+    Public Overrides Property Term2InvoiceLineID_Term2InvoiceLineIDLK() As Term2InvoiceLineViewModel
+        Get
+            Dim m_LK As Term2InvoiceLineViewModel
+            If IsDesignMode = True Then
+                Return New Term2InvoiceLineViewModel
+            End If
+
+            If ItemModel IsNot Nothing Then
+                Dim x As Term2InvoiceLineModel = CType(Me.ItemModel, TuitionApplicantModel).CoreTerm2InvoiceLine
+                If x IsNot Nothing Then
+                    m_LK = CType(Me.CreateLookupItem(Of Term2InvoiceLineViewModel)(x, Term2InvoiceLineModel.IDProperty, Term2InvoiceLineModel.Term2InvoiceLineNameProperty), Term2InvoiceLineViewModel)
+                End If
+
+                'THIS FULLY EMPOWERS 'LAZY LOADING'
+            ElseIf CType(Me.LKTuitionApplicantViewModel, ModelViewModel) IsNot Nothing Then
+                'use the underlying lookup
+                m_LK = Me.LKTuitionApplicantViewModel.Term2InvoiceLineID_Term2InvoiceLineIDLK
+                ChangePropertyValue(m_LK, Me.LKTuitionApplicantViewModel.Term2InvoiceLineID_Term2InvoiceLineIDLK, NameOf(Term2InvoiceLineID_Term2InvoiceLineIDLK))
+            End If
+
+            Return m_LK
+
+        End Get
+        Set(value As Term2InvoiceLineViewModel)
+            If Me.ItemModel IsNot Nothing Then
+                ' Captured before CoreTerm2InvoiceLine is overwritten below, so the previous line
+                ' reaches PropertyModified.
+                Dim m_OldLKModel As Term2InvoiceLineModel = CType(Me.ItemModel, TuitionApplicantModel).CoreTerm2InvoiceLine
+                Dim m_OldLKID As Guid? = Term2InvoiceLineID
+                CType(Me.ItemModel, TuitionApplicantModel).CoreTerm2InvoiceLine = If(value Is Nothing, Nothing, value.ItemModel)
+                If ChangePropertyValue(CType(Me.ItemModel, TuitionApplicantModel).CoreTerm2InvoiceLine, value?.ItemModel, NameOf(Term2InvoiceLineID_Term2InvoiceLineIDLK)) = True Then
+                    RaisePropertyChanged(NameOf(Term2InvoiceLineID))
+                    RaisePropertyChanged(NameOf(Term2InvoiceLineID_Visible))
+                    RaisePropertyChanged(NameOf(Term2InvoiceLineID_Term2InvoiceLineIDLK))
+                End If
+                Me.ItemModel.MarkAsModified()
+                If Me.Attached = True Then Me.ParentCollection.Modified = True
+                Me.Modified = True
+                PropertyModified(m_OldLKModel, CType(Me.ItemModel, TuitionApplicantModel).CoreTerm2InvoiceLine, NameOf(Term2InvoiceLineID_Term2InvoiceLineIDLK))
+            End If
+        End Set
+    End Property
+
+
+    ''' <summary>
+    ''' Follows the same pattern as TeacherID_TeacherLK, over CoreTerm3InvoiceLine, displaying
+    ''' Term3InvoiceLineName.
+    ''' </summary>
+    <LookupProperty(Lookup:="") _
+     >
+    Public Overrides Property Term3InvoiceLineID_Term3InvoiceLineIDLK() As Term3InvoiceLineViewModel
+        Get
+            Dim m_LK As Term3InvoiceLineViewModel
+            If IsDesignMode = True Then
+                Return New Term3InvoiceLineViewModel
+            End If
+
+            If ItemModel IsNot Nothing Then
+                Dim x As Term3InvoiceLineModel = CType(Me.ItemModel, TuitionApplicantModel).CoreTerm3InvoiceLine
+                If x IsNot Nothing Then
+                    m_LK = CType(Me.CreateLookupItem(Of Term3InvoiceLineViewModel)(x, Term3InvoiceLineModel.IDProperty, Term3InvoiceLineModel.Term3InvoiceLineNameProperty), Term3InvoiceLineViewModel)
+                End If
+
+                'THIS FULLY EMPOWERS 'LAZY LOADING'
+            ElseIf CType(Me.LKTuitionApplicantViewModel, ModelViewModel) IsNot Nothing Then
+                'use the underlying lookup
+                m_LK = Me.LKTuitionApplicantViewModel.Term3InvoiceLineID_Term3InvoiceLineIDLK
+                ChangePropertyValue(m_LK, Me.LKTuitionApplicantViewModel.Term3InvoiceLineID_Term3InvoiceLineIDLK, NameOf(Term3InvoiceLineID_Term3InvoiceLineIDLK))
+            End If
+
+            Return m_LK
+
+        End Get
+        Set(value As Term3InvoiceLineViewModel)
+            If Me.ItemModel IsNot Nothing Then
+                ' Captured before CoreTerm3InvoiceLine is overwritten below, so the previous line
+                ' reaches PropertyModified.
+                Dim m_OldLKModel As Term3InvoiceLineModel = CType(Me.ItemModel, TuitionApplicantModel).CoreTerm3InvoiceLine
+                Dim m_OldLKID As Guid? = Term3InvoiceLineID
+                CType(Me.ItemModel, TuitionApplicantModel).CoreTerm3InvoiceLine = If(value Is Nothing, Nothing, value.ItemModel)
+                If ChangePropertyValue(CType(Me.ItemModel, TuitionApplicantModel).CoreTerm3InvoiceLine, value?.ItemModel, NameOf(Term3InvoiceLineID_Term3InvoiceLineIDLK)) = True Then
+                    RaisePropertyChanged(NameOf(Term3InvoiceLineID))
+                    RaisePropertyChanged(NameOf(Term3InvoiceLineID_Visible))
+                    RaisePropertyChanged(NameOf(Term3InvoiceLineID_Term3InvoiceLineIDLK))
+                End If
+                Me.ItemModel.MarkAsModified()
+                If Me.Attached = True Then Me.ParentCollection.Modified = True
+                Me.Modified = True
+                PropertyModified(m_OldLKModel, CType(Me.ItemModel, TuitionApplicantModel).CoreTerm3InvoiceLine, NameOf(Term3InvoiceLineID_Term3InvoiceLineIDLK))
+            End If
+        End Set
+    End Property
+
+
+    ''' <summary>
+    ''' Follows the same pattern as TeacherID_TeacherLK, over CoreTerm4InvoiceLine, displaying
+    ''' Term4InvoiceLineName.
+    ''' </summary>
+    <LookupProperty(Lookup:="") _
+     >
+    Public Overrides Property Term4InvoiceLineID_Term4InvoiceLineIDLK() As Term4InvoiceLineViewModel
+        Get
+            Dim m_LK As Term4InvoiceLineViewModel
+            If IsDesignMode = True Then
+                Return New Term4InvoiceLineViewModel
+            End If
+
+            If ItemModel IsNot Nothing Then
+                Dim x As Term4InvoiceLineModel = CType(Me.ItemModel, TuitionApplicantModel).CoreTerm4InvoiceLine
+                If x IsNot Nothing Then
+                    m_LK = CType(Me.CreateLookupItem(Of Term4InvoiceLineViewModel)(x, Term4InvoiceLineModel.IDProperty, Term4InvoiceLineModel.Term4InvoiceLineNameProperty), Term4InvoiceLineViewModel)
+                End If
+
+                'THIS FULLY EMPOWERS 'LAZY LOADING'
+            ElseIf CType(Me.LKTuitionApplicantViewModel, ModelViewModel) IsNot Nothing Then
+                'use the underlying lookup
+                m_LK = Me.LKTuitionApplicantViewModel.Term4InvoiceLineID_Term4InvoiceLineIDLK
+                ChangePropertyValue(m_LK, Me.LKTuitionApplicantViewModel.Term4InvoiceLineID_Term4InvoiceLineIDLK, NameOf(Term4InvoiceLineID_Term4InvoiceLineIDLK))
+            End If
+
+            Return m_LK
+
+        End Get
+        Set(value As Term4InvoiceLineViewModel)
+            If Me.ItemModel IsNot Nothing Then
+                ' Captured before CoreTerm4InvoiceLine is overwritten below, so the previous line
+                ' reaches PropertyModified.
+                Dim m_OldLKModel As Term4InvoiceLineModel = CType(Me.ItemModel, TuitionApplicantModel).CoreTerm4InvoiceLine
+                Dim m_OldLKID As Guid? = Term4InvoiceLineID
+                ' The record stores the invoice line model, not the view model, and Nothing clears
+                ' it.
+                CType(Me.ItemModel, TuitionApplicantModel).CoreTerm4InvoiceLine = If(value Is Nothing, Nothing, value.ItemModel)
+                If ChangePropertyValue(CType(Me.ItemModel, TuitionApplicantModel).CoreTerm4InvoiceLine, value?.ItemModel, NameOf(Term4InvoiceLineID_Term4InvoiceLineIDLK)) = True Then
+                    RaisePropertyChanged(NameOf(Term4InvoiceLineID))
+                    RaisePropertyChanged(NameOf(Term4InvoiceLineID_Visible))
+                End If
+                Me.ItemModel.MarkAsModified()
+                If Me.Attached = True Then Me.ParentCollection.Modified = True
+                Me.Modified = True
+                PropertyModified(m_OldLKModel, CType(Me.ItemModel, TuitionApplicantModel).CoreTerm4InvoiceLine, NameOf(Term4InvoiceLineID_Term4InvoiceLineIDLK))
+            End If
+        End Set
+    End Property
+
+End Class
+
+End Namespace

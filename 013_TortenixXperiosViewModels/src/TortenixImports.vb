@@ -1,0 +1,10 @@
+Imports ClosedXML.Excel
+Imports Tortenix.Core
+Imports Tortenix.Core.Extensions
+Imports Tortenix.Core.ReportOutput.Models
+Imports Tortenix.Core.ReportOutput.ViewModels
+Imports Tortenix.Core.ViewModels
+Imports Tortenix.Xperios.ClientServices
+Imports Tortenix.Xperios.Models
+Imports Tortenix.Xperios.OpenAI
+Imports Tortenix.Xperios.Shared.ViewModels

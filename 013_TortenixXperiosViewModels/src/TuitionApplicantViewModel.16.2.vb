@@ -1,0 +1,825 @@
+Option Strict On
+Imports Tortenix.Core
+Imports Tortenix.Core.ViewModels
+Imports Tortenix.Core.ViewModels.TortenixCoreEnums
+Imports Tortenix.Xperios.Shared.ViewModels
+Partial Public Class TuitionApplicantViewModel
+    Inherits PupilActivityViewModel
+
+    ''' <summary>
+    ''' Resolves the bursary record for the Bursary1 ID. Returns Nothing when Bursary1 is Nothing,
+    ''' or when no lookup list exists to search.
+    ''' </summary>
+    Public Property Bursary1_BursaryLK As LKBursaryViewModel
+        Get
+            If Bursary1 IsNot Nothing Then
+                ' When the parent collection belongs to a BursaryViewModel, that view model's own
+                ' lookup record is returned as is. Its ID is not compared with Bursary1 here.
+                If ParentCollection?.ParentUpdateableViewModel IsNot Nothing AndAlso ParentCollection?.ParentUpdateableViewModel.GetType Is GetType(BursaryViewModel) Then
+                    Return DirectCast(ParentCollection?.ParentUpdateableViewModel, BursaryViewModel).LKBursaryViewModel
+                ElseIf ParentCollection IsNot Nothing AndAlso ParentCollection.BursaryLK Is Nothing Then
+                    Return Nothing
+                ElseIf ParentCollection Is Nothing AndAlso BursaryLK Is Nothing Then
+                    Return Nothing
+                Else
+                    ' The cached record is reused only while its ID still equals Bursary1. Once
+                    ' the ID changes, the list is searched again.
+                    If m_Bursary1_BursaryLK IsNot Nothing AndAlso
+                        (m_Bursary1_BursaryLK.ID = Bursary1) Then
+                    Else
+                        ' The parent collection's shared lookup list takes priority. The
+                        ' instance's own BursaryLK list is searched only when there is no parent
+                        ' collection.
+                        If ParentCollection IsNot Nothing Then
+                            For Each item In ParentCollection.BursaryLK
+                                ' Linear search that stops at the first matching ID. If a list
+                                ' holds duplicate IDs, the earliest one wins.
+                                If item.ID = Bursary1 Then
+                                    m_Bursary1_BursaryLK = item
+                                    Exit For
+                                End If
+                            Next
+                        Else
+                            For Each item In BursaryLK
+                                If item.ID = Bursary1 Then
+                                    m_Bursary1_BursaryLK = item
+                                    Exit For
+                                End If
+                            Next
+                        End If
+                    End If
+                    ' When the search finds no match, the field keeps whatever it held before,
+                    ' which may be Nothing.
+                    Return m_Bursary1_BursaryLK
+                End If
+            Else
+                Return Nothing
+            End If
+        End Get
+        Set(value As LKBursaryViewModel)
+            ' The field is assigned before the check, so setting Nothing clears the cache.
+            ' Bursary1 and the modified flags are left unchanged in that case.
+            m_Bursary1_BursaryLK = value
+            ' If Bursary1 is a nullable value, comparing Nothing with <> yields Nothing, which If
+            ' treats as False. The explicit Is Nothing test lets a first assignment still copy the
+            ' ID and raise Modified.
+            If m_Bursary1_BursaryLK IsNot Nothing AndAlso
+                (Bursary1 <> m_Bursary1_BursaryLK.ID OrElse Bursary1 Is Nothing) Then
+                Bursary1 = m_Bursary1_BursaryLK.ID
+                ' An attached row reports its change through the owning collection. A detached row
+                ' flags itself.
+                If Me.Attached Then
+                    ParentCollection.Modified = True
+                Else
+                    Me.Modified = True
+                End If
+            End If
+        End Set
+    End Property
+
+
+    ''' <summary>
+    ''' Bursary1_BursaryLK is read at most once outside the designer. Each read can repeat the
+    ''' lookup search.
+    ''' </summary>
+    Public ReadOnly Property Bursary1_DisplayName As String
+        Get
+            ' In the designer, a placeholder is shown instead of touching lookup data.
+            If Bootstrapper.IsDesignMode Then
+                Return VSDesignModeDisplayValue(NameOf(Bursary1))
+            ElseIf Bursary1_BursaryLK Is Nothing Then
+                Return Nothing
+            Else
+                Return Bursary1_BursaryLK.DisplayName
+            End If
+        End Get
+    End Property
+
+    <VSEditor("tblBursary", "BursaryDsc", MaxLength:=50)>
+    Public ReadOnly Property Bursary1_BursaryDsc As String
+        Get
+            If Bootstrapper.IsDesignMode Then
+                Return VSDesignModeDisplayValue("tblBursary", "BursaryDsc")
+            ElseIf Bursary1_BursaryLK Is Nothing Then
+                Return Nothing
+            Else
+                Return Bursary1_BursaryLK.BursaryDsc
+            End If
+        End Get
+    End Property
+
+    Public ReadOnly Property Bursary1_BursaryDsc_Label As String
+        Get
+            Dim s = ""
+            ' A user-defined label, returned through s, takes priority. Otherwise the language
+            ' lookup for the key is used.
+            If UserGetLabelDsc("Bursary1_BursaryDsc", s) = True Then
+                Return s
+            Else
+                Return XperiosLanguage.GetLanguageString("BursaryDsc", "Bursary")
+            End If
+        End Get
+    End Property
+
+    Public ReadOnly Property Bursary1_BursaryDsc_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("Bursary1_BursaryDsc")
+                Case CheckVisibilityEnum.Hidden
+                    Return False
+                Case CheckVisibilityEnum.Visible
+                    Return True
+                ' In View mode the field is hidden when it has no text. In VB, comparing a string
+                ' with "" is also True for Nothing, so a missing bursary hides it too. Every other
+                ' mode always shows the field, so it can be filled in.
+                Case CheckVisibilityEnum.VisibleIfDataPresent
+                    If ViewMode = ViewModeEnum.View Then
+                        If Bursary1_BursaryDsc = "" Then
+                            Return False
+                        Else : Return True
+                        End If
+                    Else
+                        Return True
+                    End If
+                ' Any visibility result not handled above hides the field.
+                Case Else
+                    Return False
+            End Select
+        End Get
+    End Property
+
+    <VSEditor("tblBursary", "Archive")>
+    Public ReadOnly Property Bursary1_Archive As Boolean
+        Get
+            If Bootstrapper.IsDesignMode Then
+                Return False
+            ElseIf Bursary1_BursaryLK Is Nothing Then
+                ' Nothing converted to Boolean is False. With no linked bursary, this reads as not
+                ' archived, the same as an unarchived bursary.
+                Return Nothing
+            Else
+                Return Bursary1_BursaryLK.Archive
+            End If
+        End Get
+    End Property
+
+    Public ReadOnly Property Bursary1_Archive_Label As String
+        Get
+            Dim s = ""
+            If UserGetLabelDsc("Bursary1_Archive", s) = True Then
+                Return s
+            Else
+                Return XperiosLanguage.GetLanguageString("Archive", "Archive")
+            End If
+        End Get
+    End Property
+
+    Public ReadOnly Property Bursary1_Archive_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("Bursary1_Archive")
+                Case CheckVisibilityEnum.Hidden
+                    Return False
+                Case CheckVisibilityEnum.Visible
+                    Return True
+                ' A Boolean always has a value, so VisibleIfDataPresent shows this field in every
+                ' view mode. The inner Select only has Case Else.
+                Case CheckVisibilityEnum.VisibleIfDataPresent
+                    Select Case ViewMode
+                        Case Else
+                            Return True
+                    End Select
+                Case Else
+                    Return False
+            End Select
+        End Get
+    End Property
+
+
+    ''' <summary>
+    ''' Same resolution rules as Bursary1_BursaryLK, applied to the Bursary2 ID and its own cache
+    ''' field.
+    ''' </summary>
+    Public Property Bursary2_BursaryLK As LKBursaryViewModel
+        Get
+            If Bursary2 IsNot Nothing Then
+                ' The parent BursaryViewModel's record is returned for Bursary2 as well. When that
+                ' parent is present, both bursary slots resolve to the same record.
+                If ParentCollection?.ParentUpdateableViewModel IsNot Nothing AndAlso ParentCollection?.ParentUpdateableViewModel.GetType Is GetType(BursaryViewModel) Then
+                    Return DirectCast(ParentCollection?.ParentUpdateableViewModel, BursaryViewModel).LKBursaryViewModel
+                ElseIf ParentCollection IsNot Nothing AndAlso ParentCollection.BursaryLK Is Nothing Then
+                    Return Nothing
+                ElseIf ParentCollection Is Nothing AndAlso BursaryLK Is Nothing Then
+                    Return Nothing
+                Else
+                    If m_Bursary2_BursaryLK IsNot Nothing AndAlso
+                        (m_Bursary2_BursaryLK.ID = Bursary2) Then
+                    Else
+                        If ParentCollection IsNot Nothing Then
+                            For Each item In ParentCollection.BursaryLK
+                                If item.ID = Bursary2 Then
+                                    m_Bursary2_BursaryLK = item
+                                    Exit For
+                                End If
+                            Next
+                        Else
+                            For Each item In BursaryLK
+                                If item.ID = Bursary2 Then
+                                    m_Bursary2_BursaryLK = item
+                                    Exit For
+                                End If
+                            Next
+                        End If
+                    End If
+                    Return m_Bursary2_BursaryLK
+                End If
+            Else
+                Return Nothing
+            End If
+        End Get
+        Set(value As LKBursaryViewModel)
+            ' The field is stored before the check, so assigning Nothing clears the cache and
+            ' leaves Bursary2 unchanged.
+            m_Bursary2_BursaryLK = value
+            ' The Is Nothing test covers a null Bursary2. There, <> yields Nothing and would skip
+            ' the assignment.
+            If m_Bursary2_BursaryLK IsNot Nothing AndAlso
+                (Bursary2 <> m_Bursary2_BursaryLK.ID OrElse Bursary2 Is Nothing) Then
+                Bursary2 = m_Bursary2_BursaryLK.ID
+                If Me.Attached Then
+                    ParentCollection.Modified = True
+                Else
+                    Me.Modified = True
+                End If
+            End If
+        End Set
+    End Property
+
+
+    Public ReadOnly Property Bursary2_DisplayName As String
+        Get
+            If Bootstrapper.IsDesignMode Then
+                Return VSDesignModeDisplayValue(NameOf(Bursary2))
+            ElseIf Bursary2_BursaryLK Is Nothing Then
+                Return Nothing
+            Else
+                Return Bursary2_BursaryLK.DisplayName
+            End If
+        End Get
+    End Property
+
+    <VSEditor("tblBursary", "BursaryDsc", MaxLength:=50)>
+    Public ReadOnly Property Bursary2_BursaryDsc As String
+        Get
+            If Bootstrapper.IsDesignMode Then
+                Return VSDesignModeDisplayValue("tblBursary", "BursaryDsc")
+            ElseIf Bursary2_BursaryLK Is Nothing Then
+                Return Nothing
+            Else
+                Return Bursary2_BursaryLK.BursaryDsc
+            End If
+        End Get
+    End Property
+
+    Public ReadOnly Property Bursary2_BursaryDsc_Label As String
+        Get
+            Dim s = ""
+            If UserGetLabelDsc("Bursary2_BursaryDsc", s) = True Then
+                Return s
+            Else
+                Return XperiosLanguage.GetLanguageString("BursaryDsc", "Bursary")
+            End If
+        End Get
+    End Property
+
+    Public ReadOnly Property Bursary2_BursaryDsc_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("Bursary2_BursaryDsc")
+                Case CheckVisibilityEnum.Hidden
+                    Return False
+                Case CheckVisibilityEnum.Visible
+                    Return True
+                ' Hidden only in View mode when the description is empty or missing. Editing modes
+                ' always show it.
+                Case CheckVisibilityEnum.VisibleIfDataPresent
+                    If ViewMode = ViewModeEnum.View Then
+                        If Bursary2_BursaryDsc = "" Then
+                            Return False
+                        Else : Return True
+                        End If
+                    Else
+                        Return True
+                    End If
+                Case Else
+                    Return False
+            End Select
+        End Get
+    End Property
+
+    <VSEditor("tblBursary", "Archive")>
+    Public ReadOnly Property Bursary2_Archive As Boolean
+        Get
+            If Bootstrapper.IsDesignMode Then
+                Return False
+            ElseIf Bursary2_BursaryLK Is Nothing Then
+                ' Nothing becomes False for a Boolean, so a missing bursary reads as not archived.
+                Return Nothing
+            Else
+                Return Bursary2_BursaryLK.Archive
+            End If
+        End Get
+    End Property
+
+    Public ReadOnly Property Bursary2_Archive_Label As String
+        Get
+            Dim s = ""
+            If UserGetLabelDsc("Bursary2_Archive", s) = True Then
+                Return s
+            Else
+                Return XperiosLanguage.GetLanguageString("Archive", "Archive")
+            End If
+        End Get
+    End Property
+
+    Public ReadOnly Property Bursary2_Archive_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("Bursary2_Archive")
+                Case CheckVisibilityEnum.Hidden
+                    Return False
+                Case CheckVisibilityEnum.Visible
+                    Return True
+                ' A Boolean always counts as present, so this shows in every view mode.
+                Case CheckVisibilityEnum.VisibleIfDataPresent
+                    Select Case ViewMode
+                        Case Else
+                            Return True
+                    End Select
+                Case Else
+                    Return False
+            End Select
+        End Get
+    End Property
+
+    Public Async Function EnsureVenueContactID_ContactLKLoadedAsync() As Task
+    End Function
+
+
+    ''' <summary>
+    ''' Getter for the venue contact record. It never loads anything itself and returns only what is
+    ''' already cached.
+    ''' </summary>
+    Public Property VenueContactID_ContactLK As LKContactViewModel
+        Get
+            ' With no contact ID, the cache is cleared so a stale contact cannot outlive a cleared
+            ' ID.
+            If VenueContactID <> Nothing Then
+                ' Each get made while the cache is empty or holds a different ID starts another
+                ' background task. UI bindings may call this getter often, so one ID can start
+                ' several tasks.
+                If m_VenueContactID_ContactLK Is Nothing OrElse m_VenueContactID_ContactLK.ID <> VenueContactID Then
+                    ' The task is not awaited. This get returns the current cache, which may be
+                    ' Nothing or the previous contact until the load finishes.
+                    Task.Run(Async Function()
+                                 Await EnsureVenueContactID_ContactLKLoadedAsync()
+                             End Function)
+                End If
+
+                Return m_VenueContactID_ContactLK
+            Else
+                m_VenueContactID_ContactLK = Nothing
+                Return m_VenueContactID_ContactLK
+            End If
+
+
+        End Get
+        Set(value As LKContactViewModel)
+            ' As with the bursary setters, the field is stored first, so assigning Nothing clears
+            ' the cache but keeps VenueContactID.
+            m_VenueContactID_ContactLK = value
+            ' The ID is copied and the row marked modified only when the new contact's ID differs
+            ' from the current one.
+            If m_VenueContactID_ContactLK IsNot Nothing AndAlso VenueContactID <> m_VenueContactID_ContactLK.ID Then
+                VenueContactID = m_VenueContactID_ContactLK.ID
+                If Me.Attached Then
+                    ParentCollection.Modified = True
+                Else
+                    Me.Modified = True
+                End If
+            End If
+        End Set
+    End Property
+    Public ReadOnly Property VenueContactID_DisplayName As String
+        Get
+            If Bootstrapper.IsDesignMode Then
+                Return VSDesignModeDisplayValue(NameOf(VenueContactID))
+            ElseIf VenueContactID_ContactLK Is Nothing Then
+                Return Nothing
+            Else
+                Return VenueContactID_ContactLK.DisplayName
+            End If
+        End Get
+    End Property
+
+    <VSEditor("tblContact", "ContactName", MaxLength:=100)>
+    Public ReadOnly Property VenueContactID_ContactName As String
+        Get
+            If Bootstrapper.IsDesignMode Then
+                Return VSDesignModeDisplayValue("tblContact", "ContactName")
+            ElseIf VenueContactID_ContactLK Is Nothing Then
+                Return Nothing
+            Else
+                Return VenueContactID_ContactLK.ContactName
+            End If
+        End Get
+    End Property
+
+    Public ReadOnly Property VenueContactID_ContactName_Label As String
+        Get
+            Dim s = ""
+            If UserGetLabelDsc("VenueContactID_ContactName", s) = True Then
+                Return s
+            Else
+                Return XperiosLanguage.GetLanguageString("ContactName", "Contact Name")
+            End If
+        End Get
+    End Property
+
+    Public ReadOnly Property VenueContactID_ContactName_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("VenueContactID_ContactName")
+                Case CheckVisibilityEnum.Hidden
+                    Return False
+                Case CheckVisibilityEnum.Visible
+                    Return True
+                Case CheckVisibilityEnum.VisibleIfDataPresent
+                    ' In View mode the field is hidden while the contact is unloaded, because ""
+                    ' also matches Nothing. It can appear once the contact has loaded.
+                    If ViewMode = ViewModeEnum.View Then
+                        If VenueContactID_ContactName = "" Then
+                            Return False
+                        Else : Return True
+                        End If
+                    Else
+                        Return True
+                    End If
+                Case Else
+                    Return False
+            End Select
+        End Get
+    End Property
+
+    <VSEditor("tblContact", "Individual")>
+    Public ReadOnly Property VenueContactID_Individual As Boolean
+        Get
+            If Bootstrapper.IsDesignMode Then
+                Return False
+            ElseIf VenueContactID_ContactLK Is Nothing Then
+                ' Nothing becomes False for a Boolean, so an unloaded contact reads as not an
+                ' individual.
+                Return Nothing
+            Else
+                Return VenueContactID_ContactLK.Individual
+            End If
+        End Get
+    End Property
+
+    Public ReadOnly Property VenueContactID_Individual_Label As String
+        Get
+            Dim s = ""
+            If UserGetLabelDsc("VenueContactID_Individual", s) = True Then
+                Return s
+            Else
+                Return XperiosLanguage.GetLanguageString("Individual", "Individual")
+            End If
+        End Get
+    End Property
+
+    Public ReadOnly Property VenueContactID_Individual_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("VenueContactID_Individual")
+                Case CheckVisibilityEnum.Hidden
+                    Return False
+                Case CheckVisibilityEnum.Visible
+                    Return True
+                ' Boolean values always count as present, so this field shows in every view mode.
+                Case CheckVisibilityEnum.VisibleIfDataPresent
+                    Select Case ViewMode
+                        Case Else
+                            Return True
+                    End Select
+                Case Else
+                    Return False
+            End Select
+        End Get
+    End Property
+
+    <VSEditor("tblContact", "Title", MaxLength:=10)>
+    Public ReadOnly Property VenueContactID_Title As String
+        Get
+            If Bootstrapper.IsDesignMode Then
+                Return VSDesignModeDisplayValue("tblContact", "Title")
+            ElseIf VenueContactID_ContactLK Is Nothing Then
+                Return Nothing
+            Else
+                Return VenueContactID_ContactLK.Title
+            End If
+        End Get
+    End Property
+
+    Public ReadOnly Property VenueContactID_Title_Label As String
+        Get
+            Dim s = ""
+            If UserGetLabelDsc("VenueContactID_Title", s) = True Then
+                Return s
+            Else
+                Return XperiosLanguage.GetLanguageString("Title", "Title")
+            End If
+        End Get
+    End Property
+
+    Public ReadOnly Property VenueContactID_Title_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("VenueContactID_Title")
+                Case CheckVisibilityEnum.Hidden
+                    Return False
+                Case CheckVisibilityEnum.Visible
+                    Return True
+                Case CheckVisibilityEnum.VisibleIfDataPresent
+                    ' In View mode the title stays hidden when it is empty or the contact is not
+                    ' loaded. Other modes always show it.
+                    If ViewMode = ViewModeEnum.View Then
+                        If VenueContactID_Title = "" Then
+                            Return False
+                        Else : Return True
+                        End If
+                    Else
+                        Return True
+                    End If
+                Case Else
+                    Return False
+            End Select
+        End Get
+    End Property
+
+    <VSEditor("tblContact", "FirstName", MaxLength:=30)>
+    Public ReadOnly Property VenueContactID_FirstName As String
+        Get
+            If Bootstrapper.IsDesignMode Then
+                Return VSDesignModeDisplayValue("tblContact", "FirstName")
+            ElseIf VenueContactID_ContactLK Is Nothing Then
+                Return Nothing
+            Else
+                Return VenueContactID_ContactLK.FirstName
+            End If
+        End Get
+    End Property
+
+    Public ReadOnly Property VenueContactID_FirstName_Label As String
+        Get
+            Dim s = ""
+            If UserGetLabelDsc("VenueContactID_FirstName", s) = True Then
+                Return s
+            Else
+                Return XperiosLanguage.GetLanguageString("FirstName", "First Name")
+            End If
+        End Get
+    End Property
+
+    Public ReadOnly Property VenueContactID_FirstName_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("VenueContactID_FirstName")
+                Case CheckVisibilityEnum.Hidden
+                    Return False
+                Case CheckVisibilityEnum.Visible
+                    Return True
+                Case CheckVisibilityEnum.VisibleIfDataPresent
+                    ' Hidden in View mode when the first name is empty or the contact is not
+                    ' loaded.
+                    If ViewMode = ViewModeEnum.View Then
+                        If VenueContactID_FirstName = "" Then
+                            Return False
+                        Else : Return True
+                        End If
+                    Else
+                        Return True
+                    End If
+                Case Else
+                    Return False
+            End Select
+        End Get
+    End Property
+
+    <VSEditor("tblContact", "MiddleName", MaxLength:=30)>
+    Public ReadOnly Property VenueContactID_MiddleName As String
+        Get
+            If Bootstrapper.IsDesignMode Then
+                Return VSDesignModeDisplayValue("tblContact", "MiddleName")
+            ElseIf VenueContactID_ContactLK Is Nothing Then
+                Return Nothing
+            Else
+                Return VenueContactID_ContactLK.MiddleName
+            End If
+        End Get
+    End Property
+
+    Public ReadOnly Property VenueContactID_MiddleName_Label As String
+        Get
+            Dim s = ""
+            If UserGetLabelDsc("VenueContactID_MiddleName", s) = True Then
+                Return s
+            Else
+                Return XperiosLanguage.GetLanguageString("MiddleName", "Middle Name")
+            End If
+        End Get
+    End Property
+
+    Public ReadOnly Property VenueContactID_MiddleName_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("VenueContactID_MiddleName")
+                Case CheckVisibilityEnum.Hidden
+                    Return False
+                Case CheckVisibilityEnum.Visible
+                    Return True
+                Case CheckVisibilityEnum.VisibleIfDataPresent
+                    ' Hidden in View mode when the middle name is empty or the contact is not
+                    ' loaded.
+                    If ViewMode = ViewModeEnum.View Then
+                        If VenueContactID_MiddleName = "" Then
+                            Return False
+                        Else : Return True
+                        End If
+                    Else
+                        Return True
+                    End If
+                Case Else
+                    Return False
+            End Select
+        End Get
+    End Property
+
+    <VSEditor("tblContact", "LastName", MaxLength:=30)>
+    Public ReadOnly Property VenueContactID_LastName As String
+        Get
+            If Bootstrapper.IsDesignMode Then
+                Return VSDesignModeDisplayValue("tblContact", "LastName")
+            ElseIf VenueContactID_ContactLK Is Nothing Then
+                Return Nothing
+            Else
+                Return VenueContactID_ContactLK.LastName
+            End If
+        End Get
+    End Property
+
+    Public ReadOnly Property VenueContactID_LastName_Label As String
+        Get
+            Dim s = ""
+            If UserGetLabelDsc("VenueContactID_LastName", s) = True Then
+                Return s
+            Else
+                Return XperiosLanguage.GetLanguageString("LastName", "Last Name")
+            End If
+        End Get
+    End Property
+
+    Public ReadOnly Property VenueContactID_LastName_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("VenueContactID_LastName")
+                Case CheckVisibilityEnum.Hidden
+                    Return False
+                Case CheckVisibilityEnum.Visible
+                    Return True
+                Case CheckVisibilityEnum.VisibleIfDataPresent
+                    ' Hidden in View mode when the last name is empty or the contact is not
+                    ' loaded.
+                    If ViewMode = ViewModeEnum.View Then
+                        If VenueContactID_LastName = "" Then
+                            Return False
+                        Else : Return True
+                        End If
+                    Else
+                        Return True
+                    End If
+                Case Else
+                    Return False
+            End Select
+        End Get
+    End Property
+
+    <VSEditor("tblContact", "KnownAs", MaxLength:=100)>
+    Public ReadOnly Property VenueContactID_KnownAs As String
+        Get
+            If Bootstrapper.IsDesignMode Then
+                Return VSDesignModeDisplayValue("tblContact", "KnownAs")
+            ElseIf VenueContactID_ContactLK Is Nothing Then
+                Return Nothing
+            Else
+                Return VenueContactID_ContactLK.KnownAs
+            End If
+        End Get
+    End Property
+
+    Public ReadOnly Property VenueContactID_KnownAs_Label As String
+        Get
+            Dim s = ""
+            If UserGetLabelDsc("VenueContactID_KnownAs", s) = True Then
+                Return s
+            Else
+                Return XperiosLanguage.GetLanguageString("KnownAs", "Known As")
+            End If
+        End Get
+    End Property
+
+    Public ReadOnly Property VenueContactID_KnownAs_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("VenueContactID_KnownAs")
+                Case CheckVisibilityEnum.Hidden
+                    Return False
+                Case CheckVisibilityEnum.Visible
+                    Return True
+                Case CheckVisibilityEnum.VisibleIfDataPresent
+                    ' Hidden in View mode when the known-as name is empty or the contact is not
+                    ' loaded.
+                    If ViewMode = ViewModeEnum.View Then
+                        If VenueContactID_KnownAs = "" Then
+                            Return False
+                        Else : Return True
+                        End If
+                    Else
+                        Return True
+                    End If
+                Case Else
+                    Return False
+            End Select
+        End Get
+    End Property
+
+    <VSEditor("tblContact", "Email", MaxLength:=100)>
+    Public ReadOnly Property VenueContactID_Email As String
+        Get
+            If Bootstrapper.IsDesignMode Then
+                Return VSDesignModeDisplayValue("tblContact", "Email")
+            ElseIf VenueContactID_ContactLK Is Nothing Then
+                Return Nothing
+            Else
+                Return VenueContactID_ContactLK.Email
+            End If
+        End Get
+    End Property
+
+    Public ReadOnly Property VenueContactID_Email_Label As String
+        Get
+            Dim s = ""
+            If UserGetLabelDsc("VenueContactID_Email", s) = True Then
+                Return s
+            Else
+                Return XperiosLanguage.GetLanguageString("Email", "Email")
+            End If
+        End Get
+    End Property
+
+    Public ReadOnly Property VenueContactID_Email_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("VenueContactID_Email")
+                Case CheckVisibilityEnum.Hidden
+                    Return False
+                Case CheckVisibilityEnum.Visible
+                    Return True
+                Case CheckVisibilityEnum.VisibleIfDataPresent
+                    ' Hidden in View mode when the email is empty or the contact is not loaded.
+                    If ViewMode = ViewModeEnum.View Then
+                        If VenueContactID_Email = "" Then
+                            Return False
+                        Else : Return True
+                        End If
+                    Else
+                        Return True
+                    End If
+                Case Else
+                    Return False
+            End Select
+        End Get
+    End Property
+
+    <VSEditor("tblContact", "WorkEmail", MaxLength:=100)>
+    Public ReadOnly Property VenueContactID_WorkEmail As String
+        Get
+            If Bootstrapper.IsDesignMode Then
+                Return VSDesignModeDisplayValue("tblContact", "WorkEmail")
+            ElseIf VenueContactID_ContactLK Is Nothing Then
+                Return Nothing
+            Else
+                Return VenueContactID_ContactLK.WorkEmail
+            End If
+        End Get
+    End Property
+
+    Public ReadOnly Property VenueContactID_WorkEmail_Label As String
+        Get
+            Dim s = ""
+            If UserGetLabelDsc("VenueContactID_WorkEmail", s) = True Then
+                Return s
+            Else
+                Return XperiosLanguage.GetLanguageString("WorkEmail", "Work Email")
+            End If
+        End Get
+    End Property
+
+End Class

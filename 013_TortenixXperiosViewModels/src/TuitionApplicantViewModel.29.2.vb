@@ -1,0 +1,716 @@
+Imports Tortenix.Core
+Imports Tortenix.Core.ViewModels
+Imports Tortenix.Xperios.Models
+Imports Tortenix.Xperios.Shared.ViewModels
+
+Partial Public Class TuitionApplicantViewModel
+    Inherits PupilActivityViewModel
+
+#Region " Archive "
+
+    ''' <summary>
+    ''' When UserGetLabelDsc returns True, whatever it left in sStr is returned unchanged.
+    ''' Otherwise the language string for "Archive" is used, with "Archive" as its default text.
+    ''' </summary>
+    Public ReadOnly Property LedgerCode_Archive_Label As String
+        Get
+            Dim sStr As String = ""
+            If UserGetLabelDsc("LedgerCode_Archive", sStr) = False Then
+                sStr = XperiosLanguage.GetLanguageString("Archive", "Archive")
+            End If
+            Return sStr
+        End Get
+    End Property
+    Public ReadOnly Property LedgerCode_Archive_Visible As Boolean
+        Get
+            ' VisibleOnEdit is treated the same as Visible here, so this field is shown in
+            ' View mode too. Any unhandled visibility value hides it.
+            Select Case UserCodeCheckVisibility("LedgerCode_Archive")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                    Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
+                    Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleOnEdit
+                    Return True
+            End Select
+
+            Return False
+        End Get
+    End Property
+
+#End Region
+
+#Region " AdditionalInformationForm "
+
+    Public Property AdditionalInformationForm_TortenixFormLK As LKTortenixFormViewModel
+        Get
+            ' Without a linked form key, every property derived from this one reads as
+            ' Nothing, 0, "" or False.
+            Dim oGuid As Guid? = AdditionalInformationForm
+            If oGuid IsNot Nothing Then
+                ' GetType Is compares the exact runtime type, so a class derived from
+                ' TortenixFormViewModel does not take this branch and uses the list lookup
+                ' below. Inside a form view model, the parent's own lookup entry is returned
+                ' without comparing its ID against AdditionalInformationForm.
+                If ParentCollection?.ParentUpdateableViewModel?.GetType Is GetType(TortenixFormViewModel) Then
+                    Return CType(ParentCollection.ParentUpdateableViewModel, TortenixFormViewModel).LKTortenixFormViewModel
+                ElseIf ParentCollection IsNot Nothing AndAlso ParentCollection.TortenixFormLK Is Nothing Then
+                    Return Nothing
+                ElseIf ParentCollection Is Nothing AndAlso TortenixFormLK Is Nothing Then
+                    Return Nothing
+                Else
+                    ' The cached entry is reused while its ID still equals the stored key. Any
+                    ' change to AdditionalInformationForm forces a fresh scan on the next
+                    ' read.
+                    If m_AdditionalInformationForm_TortenixFormLK Is Nothing _
+                        OrElse m_AdditionalInformationForm_TortenixFormLK.ID <> AdditionalInformationForm Then
+
+                        ' When the applicant belongs to a collection, only the collection's
+                        ' list is searched. The applicant's own TortenixFormLK is used only
+                        ' when there is no ParentCollection.
+                        If ParentCollection IsNot Nothing Then
+                            For Each oTortenixForm In ParentCollection.TortenixFormLK
+                                ' The first entry with a matching ID wins. Later duplicates
+                                ' are never reached.
+                                If oTortenixForm.ID = AdditionalInformationForm Then
+                                    m_AdditionalInformationForm_TortenixFormLK = oTortenixForm
+                                    Exit For
+                                End If
+                            Next
+                        Else
+                            For Each oTortenixForm In TortenixFormLK
+                                If oTortenixForm.ID = AdditionalInformationForm Then
+                                    m_AdditionalInformationForm_TortenixFormLK = oTortenixForm
+                                    Exit For
+                                End If
+                            Next
+                        End If
+                    End If
+                    Return m_AdditionalInformationForm_TortenixFormLK
+                End If
+            End If
+            Return Nothing
+        End Get
+        Set(value As LKTortenixFormViewModel)
+            ' Assigning Nothing only clears the cached entry. The stored
+            ' AdditionalInformationForm key and the Modified flags are left as they are, so
+            ' the next read looks the entry up again from the key.
+            m_AdditionalInformationForm_TortenixFormLK = value
+            ' Because AdditionalInformationForm can be Nothing, comparing it with <> gives
+            ' Nothing, which counts as False, so the Is Nothing test is what lets a new form
+            ' be linked to an applicant that has none yet.
+            If m_AdditionalInformationForm_TortenixFormLK IsNot Nothing _
+                AndAlso (AdditionalInformationForm <> m_AdditionalInformationForm_TortenixFormLK.ID _
+                OrElse AdditionalInformationForm Is Nothing) Then
+
+                ' The key is written only when it actually changes, so assigning the entry
+                ' that is already linked does not mark anything as modified.
+                AdditionalInformationForm = m_AdditionalInformationForm_TortenixFormLK.ID
+                ' This relies on ParentCollection being set whenever Attached is True. An
+                ' attached applicant marks its collection as modified, not itself.
+                If Attached Then
+                    ParentCollection.Modified = True
+                Else
+                    Modified = True
+                End If
+            End If
+        End Set
+    End Property
+    Public ReadOnly Property AdditionalInformationForm_DisplayName As String
+        Get
+            ' In the designer, a fixed placeholder is shown instead of resolving the linked
+            ' form.
+            If Bootstrapper.IsDesignMode Then
+                Return "(DisplayName)"
+            Else
+                ' Returns Nothing when no form is linked or no matching entry is found.
+                Return Me.AdditionalInformationForm_TortenixFormLK?.DisplayName
+            End If
+        End Get
+    End Property
+    <VSEditor("tblTortenixForm", "TortenixFormDsc", MaxLength:=100)>
+    Public ReadOnly Property AdditionalInformationForm_TortenixFormDsc As String
+        Get
+            If Bootstrapper.IsDesignMode Then
+                Return "(TortenixFormDsc Value)"
+            Else
+                Return Me.AdditionalInformationForm_TortenixFormLK?.TortenixFormDsc
+            End If
+        End Get
+    End Property
+    Public ReadOnly Property AdditionalInformationForm_TortenixFormDsc_Label As String
+        Get
+            Dim sStr As String = ""
+            ' A user label configured for this field overrides the shared "TortenixFormDsc"
+            ' language string. The hire form's description label falls back to the same key.
+            If UserGetLabelDsc("AdditionalInformationForm_TortenixFormDsc", sStr) = False Then
+                sStr = XperiosLanguage.GetLanguageString("TortenixFormDsc", "Tortenix Form")
+            End If
+            Return sStr
+        End Get
+    End Property
+    Public ReadOnly Property AdditionalInformationForm_TortenixFormDsc_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("AdditionalInformationForm_TortenixFormDsc")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                    Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
+                    Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleOnEdit
+                    ' VisibleOnEdit means the field is always shown while editing, and shown
+                    ' in View mode only when there is a value to show.
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
+                        ' In VB a string that is Nothing compares equal to "", so a missing
+                        ' form and a blank description both hide the field in View mode.
+                        If AdditionalInformationForm_TortenixFormDsc = "" Then
+                            Return False
+                        Else
+                            Return True
+                        End If
+                    Else
+                        Return True
+                    End If
+            End Select
+
+            ' Any visibility value other than the three handled here hides the field.
+            Return False
+        End Get
+    End Property
+    <VSEditor("tblTortenixForm", "TortenixFormType")>
+    Public ReadOnly Property AdditionalInformationForm_TortenixFormType As Integer
+        Get
+            If Bootstrapper.IsDesignMode Then
+                ' The designer placeholder is 1, so a design-time preview shows "Audition
+                ' Application" as the formatted type.
+                Return 1
+            Else
+                ' With no linked form, the type falls back to 0, which none of the names or
+                ' visibility checks treat as a real type.
+                Return If(Me.AdditionalInformationForm_TortenixFormLK?.TortenixFormType, 0)
+            End If
+        End Get
+    End Property
+    Public ReadOnly Property AdditionalInformationForm_TortenixFormType_Formatted As String
+        Get
+            Dim sStr As String = ""
+            ' A user-configured formatted value takes priority over the built-in names below.
+            If UserGetFormattedValue("AdditionalInformationForm_TortenixFormType", sStr) Then Return sStr
+            ' Only 1 to 8 have names. For example, 5 gives "Tuition Application", while 0 (no
+            ' linked form) or any other number gives "".
+            Select Case AdditionalInformationForm_TortenixFormType
+                Case 1
+                    Return "Audition Application"
+                Case 2
+                    Return "Event Application"
+                Case 3
+                    Return "Exam Application"
+                Case 4
+                    Return "Group Application"
+                Case 5
+                    Return "Tuition Application"
+                Case 6
+                    Return "Hire Application"
+                Case 7
+                    Return "Record Card"
+                Case 8
+                    Return "Note Of Interest"
+            End Select
+
+            Return ""
+        End Get
+    End Property
+    Public ReadOnly Property AdditionalInformationForm_TortenixFormType_Label As String
+        Get
+            Dim sStr As String = ""
+            ' The "TortenixFormType" language key is shared with the hire form's type label,
+            ' so changing its text changes both.
+            If UserGetLabelDsc("AdditionalInformationForm_TortenixFormType", sStr) = False Then
+                sStr = XperiosLanguage.GetLanguageString("TortenixFormType", "Tortenix Form Type")
+            End If
+            Return sStr
+        End Get
+    End Property
+    Public ReadOnly Property AdditionalInformationForm_TortenixFormType_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("AdditionalInformationForm_TortenixFormType")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                    Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
+                    Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleOnEdit
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
+                        ' The type reads 0 whenever no form is linked, so in View mode an
+                        ' unlinked applicant hides the type field.
+                        If AdditionalInformationForm_TortenixFormType = 0 Then
+                            Return False
+                        Else
+                            Return True
+                        End If
+                    Else
+                        Return True
+                    End If
+            End Select
+
+            Return False
+        End Get
+    End Property
+    Public ReadOnly Property AdditionalInformationForm_TortenixFormType_AuditionApplication_Visible As Boolean
+        Get
+            ' Unlike the description and type fields, the per-type options treat VisibleOnEdit
+            ' the same as Visible, whatever the ViewMode.
+            Select Case UserCodeCheckVisibility("AdditionalInformationForm_TortenixFormType_AuditionApplication")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                    Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
+                    Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleOnEdit
+                    Return True
+            End Select
+
+            Return False
+        End Get
+    End Property
+    Public ReadOnly Property AdditionalInformationForm_TortenixFormType_EventApplication_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("AdditionalInformationForm_TortenixFormType_EventApplication")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                    Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
+                    Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleOnEdit
+                    Return True
+            End Select
+
+            Return False
+        End Get
+    End Property
+    Public ReadOnly Property AdditionalInformationForm_TortenixFormType_ExamApplication_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("AdditionalInformationForm_TortenixFormType_ExamApplication")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                    Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
+                    Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleOnEdit
+                    Return True
+            End Select
+
+            Return False
+        End Get
+    End Property
+    Public ReadOnly Property AdditionalInformationForm_TortenixFormType_GroupApplication_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("AdditionalInformationForm_TortenixFormType_GroupApplication")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                    Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
+                    Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleOnEdit
+                    Return True
+            End Select
+
+            Return False
+        End Get
+    End Property
+    Public ReadOnly Property AdditionalInformationForm_TortenixFormType_TuitionApplication_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("AdditionalInformationForm_TortenixFormType_TuitionApplication")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                    Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
+                    Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleOnEdit
+                    Return True
+            End Select
+
+            Return False
+        End Get
+    End Property
+    Public ReadOnly Property AdditionalInformationForm_TortenixFormType_HireApplication_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("AdditionalInformationForm_TortenixFormType_HireApplication")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                    Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
+                    Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleOnEdit
+                    Return True
+            End Select
+
+            Return False
+        End Get
+    End Property
+    Public ReadOnly Property AdditionalInformationForm_TortenixFormType_RecordCard_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("AdditionalInformationForm_TortenixFormType_RecordCard")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                    Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
+                    Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleOnEdit
+                    Return True
+            End Select
+
+            Return False
+        End Get
+    End Property
+    Public ReadOnly Property AdditionalInformationForm_TortenixFormType_NoteOfInterest_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("AdditionalInformationForm_TortenixFormType_NoteOfInterest")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                    Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
+                    Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleOnEdit
+                    Return True
+            End Select
+
+            Return False
+        End Get
+    End Property
+    <VSEditor("tblTortenixForm", "Archive")>
+    Public ReadOnly Property AdditionalInformationForm_Archive As Boolean
+        Get
+            If Bootstrapper.IsDesignMode Then
+                Return False
+            Else
+                ' With no linked form, the archive flag reads False.
+                Return If(Me.AdditionalInformationForm_TortenixFormLK?.Archive, False)
+            End If
+        End Get
+    End Property
+    Public ReadOnly Property AdditionalInformationForm_Archive_Label As String
+        Get
+            Dim sStr As String = ""
+            If UserGetLabelDsc("AdditionalInformationForm_Archive", sStr) = False Then
+                sStr = XperiosLanguage.GetLanguageString("Archive", "Archive")
+            End If
+            Return sStr
+        End Get
+    End Property
+    Public ReadOnly Property AdditionalInformationForm_Archive_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("AdditionalInformationForm_Archive")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                    Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
+                    Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleOnEdit
+                    Return True
+            End Select
+
+            Return False
+        End Get
+    End Property
+
+#End Region
+
+#Region " HireInformationForm "
+
+    ''' <summary>
+    ''' This works the same way as AdditionalInformationForm_TortenixFormLK, keyed on
+    ''' HireInformationForm and caching into its own field, so changes to one should be mirrored
+    ''' in the other.
+    ''' </summary>
+    Public Property HireInformationForm_TortenixFormLK As LKTortenixFormViewModel
+        Get
+            Dim oGuid As Guid? = HireInformationForm
+            If oGuid IsNot Nothing Then
+                ' Inside a form view model, this returns the parent's own lookup entry, just
+                ' as for the additional-information form, so both forms resolve to that same
+                ' entry there.
+                If ParentCollection?.ParentUpdateableViewModel?.GetType Is GetType(TortenixFormViewModel) Then
+                    Return CType(ParentCollection.ParentUpdateableViewModel, TortenixFormViewModel).LKTortenixFormViewModel
+                ElseIf ParentCollection IsNot Nothing AndAlso ParentCollection.TortenixFormLK Is Nothing Then
+                    Return Nothing
+                ElseIf ParentCollection Is Nothing AndAlso TortenixFormLK Is Nothing Then
+                    Return Nothing
+                Else
+                    ' The cache is refreshed only when it is empty or its ID no longer matches
+                    ' HireInformationForm.
+                    If m_HireInformationForm_TortenixFormLK Is Nothing _
+                        OrElse m_HireInformationForm_TortenixFormLK.ID <> HireInformationForm Then
+
+                        If ParentCollection IsNot Nothing Then
+                            For Each oTortenixForm In ParentCollection.TortenixFormLK
+                                If oTortenixForm.ID = HireInformationForm Then
+                                    m_HireInformationForm_TortenixFormLK = oTortenixForm
+                                    Exit For
+                                End If
+                            Next
+                        Else
+                            For Each oTortenixForm In TortenixFormLK
+                                If oTortenixForm.ID = HireInformationForm Then
+                                    m_HireInformationForm_TortenixFormLK = oTortenixForm
+                                    Exit For
+                                End If
+                            Next
+                        End If
+                    End If
+                    Return m_HireInformationForm_TortenixFormLK
+                End If
+            End If
+            Return Nothing
+        End Get
+        Set(value As LKTortenixFormViewModel)
+            ' Assigning Nothing clears only the cached entry, not the stored
+            ' HireInformationForm key.
+            m_HireInformationForm_TortenixFormLK = value
+            ' The Is Nothing test is needed because comparing a key that is Nothing with <>
+            ' yields Nothing, which counts as False.
+            If m_HireInformationForm_TortenixFormLK IsNot Nothing _
+                AndAlso (HireInformationForm <> m_HireInformationForm_TortenixFormLK.ID _
+                OrElse HireInformationForm Is Nothing) Then
+
+                HireInformationForm = m_HireInformationForm_TortenixFormLK.ID
+                ' This relies on ParentCollection being set whenever Attached is True.
+                If Attached Then
+                    ParentCollection.Modified = True
+                Else
+                    Modified = True
+                End If
+            End If
+        End Set
+    End Property
+    Public ReadOnly Property HireInformationForm_DisplayName As String
+        Get
+            If Bootstrapper.IsDesignMode Then
+                Return "(DisplayName)"
+            Else
+                Return Me.HireInformationForm_TortenixFormLK?.DisplayName
+            End If
+        End Get
+    End Property
+    <VSEditor("tblTortenixForm", "TortenixFormDsc", MaxLength:=100)>
+    Public ReadOnly Property HireInformationForm_TortenixFormDsc As String
+        Get
+            If Bootstrapper.IsDesignMode Then
+                Return "(TortenixFormDsc Value)"
+            Else
+                Return Me.HireInformationForm_TortenixFormLK?.TortenixFormDsc
+            End If
+        End Get
+    End Property
+    Public ReadOnly Property HireInformationForm_TortenixFormDsc_Label As String
+        Get
+            Dim sStr As String = ""
+            If UserGetLabelDsc("HireInformationForm_TortenixFormDsc", sStr) = False Then
+                sStr = XperiosLanguage.GetLanguageString("TortenixFormDsc", "Tortenix Form")
+            End If
+            Return sStr
+        End Get
+    End Property
+    Public ReadOnly Property HireInformationForm_TortenixFormDsc_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("HireInformationForm_TortenixFormDsc")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                    Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
+                    Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleOnEdit
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
+                        ' A description that is Nothing equals "" in VB, so both hide the
+                        ' field in View mode.
+                        If HireInformationForm_TortenixFormDsc = "" Then
+                            Return False
+                        Else
+                            Return True
+                        End If
+                    Else
+                        Return True
+                    End If
+            End Select
+
+            Return False
+        End Get
+    End Property
+    <VSEditor("tblTortenixForm", "TortenixFormType")>
+    Public ReadOnly Property HireInformationForm_TortenixFormType As Integer
+        Get
+            If Bootstrapper.IsDesignMode Then
+                Return 1
+            Else
+                ' With no linked hire form, the type reads 0.
+                Return If(Me.HireInformationForm_TortenixFormLK?.TortenixFormType, 0)
+            End If
+        End Get
+    End Property
+    Public ReadOnly Property HireInformationForm_TortenixFormType_Formatted As String
+        Get
+            Dim sStr As String = ""
+            ' A user-configured formatted value overrides the built-in names. Numbers outside
+            ' 1 to 8 give "".
+            If UserGetFormattedValue("HireInformationForm_TortenixFormType", sStr) Then Return sStr
+            Select Case HireInformationForm_TortenixFormType
+                Case 1
+                    Return "Audition Application"
+                Case 2
+                    Return "Event Application"
+                Case 3
+                    Return "Exam Application"
+                Case 4
+                    Return "Group Application"
+                Case 5
+                    Return "Tuition Application"
+                Case 6
+                    Return "Hire Application"
+                Case 7
+                    Return "Record Card"
+                Case 8
+                    Return "Note Of Interest"
+            End Select
+
+            Return ""
+        End Get
+    End Property
+    Public ReadOnly Property HireInformationForm_TortenixFormType_Label As String
+        Get
+            Dim sStr As String = ""
+            If UserGetLabelDsc("HireInformationForm_TortenixFormType", sStr) = False Then
+                sStr = XperiosLanguage.GetLanguageString("TortenixFormType", "Tortenix Form Type")
+            End If
+            Return sStr
+        End Get
+    End Property
+    Public ReadOnly Property HireInformationForm_TortenixFormType_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("HireInformationForm_TortenixFormType")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                    Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
+                    Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleOnEdit
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
+                        ' A type of 0 means no linked form, so the field is hidden in View
+                        ' mode under VisibleOnEdit.
+                        If HireInformationForm_TortenixFormType = 0 Then
+                            Return False
+                        Else
+                            Return True
+                        End If
+                    Else
+                        Return True
+                    End If
+            End Select
+
+            Return False
+        End Get
+    End Property
+    Public ReadOnly Property HireInformationForm_TortenixFormType_AuditionApplication_Visible As Boolean
+        Get
+            ' VisibleOnEdit shows this option in every ViewMode. Any unhandled visibility
+            ' value hides it.
+            Select Case UserCodeCheckVisibility("HireInformationForm_TortenixFormType_AuditionApplication")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                    Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
+                    Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleOnEdit
+                    Return True
+            End Select
+
+            Return False
+        End Get
+    End Property
+    Public ReadOnly Property HireInformationForm_TortenixFormType_EventApplication_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("HireInformationForm_TortenixFormType_EventApplication")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                    Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
+                    Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleOnEdit
+                    Return True
+            End Select
+
+            Return False
+        End Get
+    End Property
+    Public ReadOnly Property HireInformationForm_TortenixFormType_ExamApplication_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("HireInformationForm_TortenixFormType_ExamApplication")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                    Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
+                    Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleOnEdit
+                    Return True
+            End Select
+
+            Return False
+        End Get
+    End Property
+    Public ReadOnly Property HireInformationForm_TortenixFormType_GroupApplication_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("HireInformationForm_TortenixFormType_GroupApplication")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                    Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
+                    Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleOnEdit
+                    Return True
+            End Select
+
+            Return False
+        End Get
+    End Property
+    Public ReadOnly Property HireInformationForm_TortenixFormType_TuitionApplication_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("HireInformationForm_TortenixFormType_TuitionApplication")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                    Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
+                    Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleOnEdit
+                    Return True
+            End Select
+
+            Return False
+        End Get
+    End Property
+    Public ReadOnly Property HireInformationForm_TortenixFormType_HireApplication_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("HireInformationForm_TortenixFormType_HireApplication")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                    Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
+                    Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleOnEdit
+                    Return True
+            End Select
+
+            Return False
+        End Get
+    End Property
+    Public ReadOnly Property HireInformationForm_TortenixFormType_RecordCard_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("HireInformationForm_TortenixFormType_RecordCard")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                    Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
+                    Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleOnEdit
+                    Return True
+            End Select
+
+            Return False
+        End Get
+    End Property
+    Public ReadOnly Property HireInformationForm_TortenixFormType_NoteOfInterest_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("HireInformationForm_TortenixFormType_NoteOfInterest")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                    Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
+                    Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleOnEdit
+                    Return True
+            End Select
+
+            Return False
+        End Get
+    End Property
+
+#End Region
+
+End Class

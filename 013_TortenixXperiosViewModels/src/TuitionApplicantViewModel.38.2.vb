@@ -1,0 +1,782 @@
+Option Strict On
+Option Explicit On
+
+Imports Tortenix.Core.ViewModels
+Imports Tortenix.Core.Models
+Imports Tortenix.Xperios.Models
+Imports Tortenix.Core
+Imports Tortenix.Xperios.Shared.ViewModels
+
+Partial Public Class TuitionApplicantViewModel
+    Inherits Tortenix.Xperios.ViewModels.PupilActivityViewModel
+
+    ''' <summary>
+    ''' Every _Visible property follows the same order. A user-code override from
+    ''' UserCodeCheckVisibility decides first; UseDefault then applies the field's own rule, and
+    ''' any other enum value hides the field. Here the default hides an unset
+    ''' TeacherActivityType in Display mode only, so editing modes always show it.
+    ''' </summary>
+    Public ReadOnly Property ServiceType_TeacherActivityType_Visible() As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("ServiceType_TeacherActivityType")
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysHidden
+                    Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysVisible
+                    Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display Then
+
+                        If ServiceType_TeacherActivityType.HasValue Then
+                            Return True
+                        Else
+                            Return False
+                        End If
+
+                    Else
+                        Return True
+                    End If
+
+                Case Else
+                    ' Any CheckVisibilityEnum value other than the three handled ones hides
+                    ' the field.
+                    Return False
+            End Select
+        End Get
+    End Property
+
+    <VSEditor("tblServiceType", "UseGenericEmailForSLA")>
+    Public ReadOnly Property ServiceType_UseGenericEmailForSLA() As System.Boolean
+        Get
+            ' Design mode returns fixed placeholder values so the designer can render without
+            ' a resolved lookup. The runtime path below never sees them.
+            If Bootstrapper.IsDesignMode = True Then Return False
+            Dim l As LKServiceTypeViewModel = ServiceType_ServiceTypeLK
+            ' With no service type resolved, the flag reads False rather than raising an
+            ' error.
+            If l Is Nothing Then Return False
+
+            Return l.UseGenericEmailForSLA
+        End Get
+    End Property
+
+    Public ReadOnly Property ServiceType_UseGenericEmailForSLA_Label() As String
+        Get
+            Dim label As String = ""
+            ' UserGetLabelDsc fills label through its second argument and returns False when
+            ' no user label exists. Only then does the language-string lookup run, with the
+            ' quoted English text as its fallback.
+            If (Me.UserGetLabelDsc("ServiceType_UseGenericEmailForSLA", label)) = False Then
+                label = XperiosLanguage.GetLanguageString("UseGenericEmailForSLA", "Use Generic Email For SLA")
+            End If
+            Return label
+        End Get
+    End Property
+
+    Public ReadOnly Property ServiceType_UseGenericEmailForSLA_Visible() As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("ServiceType_UseGenericEmailForSLA")
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysHidden
+                    Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysVisible
+                    Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
+                    ' Both branches return True, so under UseDefault this field shows in every
+                    ' view mode, including when the value is False or no service type is
+                    ' resolved.
+                    Select Case Me.ViewMode
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.DisplayDetails
+                            Return True
+                        Case Else
+                            Return True
+                    End Select
+                Case Else
+                    Return False
+            End Select
+        End Get
+    End Property
+
+    <VSEditor("tblServiceType", "SLASignRequestSubject", MaxLength:=200)>
+    Public ReadOnly Property ServiceType_SLASignRequestSubject() As System.String
+        Get
+            ' The placeholder appears only in design mode; at runtime a missing lookup gives
+            ' Nothing.
+            If Bootstrapper.IsDesignMode = True Then Return "(SLASignRequestSubject Value)"
+            Dim l As LKServiceTypeViewModel = ServiceType_ServiceTypeLK
+            If l Is Nothing Then Return Nothing
+
+            Return l.SLASignRequestSubject
+        End Get
+    End Property
+
+    Public ReadOnly Property ServiceType_SLASignRequestSubject_Label() As String
+        Get
+            Dim label As String = ""
+            If (Me.UserGetLabelDsc("ServiceType_SLASignRequestSubject", label)) = False Then
+                ' The user-label key is the full property-style name, while the language key
+                ' omits the ServiceType_ prefix.
+                label = XperiosLanguage.GetLanguageString("SLASignRequestSubject", "SLASign Request Subject")
+            End If
+            Return label
+        End Get
+    End Property
+
+    Public ReadOnly Property ServiceType_SLASignRequestSubject_Visible() As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("ServiceType_SLASignRequestSubject")
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysHidden
+                    Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysVisible
+                    Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
+                    If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display Then
+                        ' VB string = treats Nothing as equal to "", so in Display mode this
+                        ' hides both an empty subject and a missing service-type lookup.
+                        If ServiceType_SLASignRequestSubject = "" Then Return False
+                    End If
+                    Return True
+                Case Else
+                    Return False
+            End Select
+        End Get
+    End Property
+
+    <VSEditor("tblServiceType", "SLASignRequestReminderPeriod")>
+    Public ReadOnly Property ServiceType_SLASignRequestReminderPeriod() As System.Int32
+        Get
+            If Bootstrapper.IsDesignMode = True Then Return 1
+            Dim l As LKServiceTypeViewModel = ServiceType_ServiceTypeLK
+            ' With no service-type lookup the period reads 0, the same as a stored zero. The
+            ' Display-mode rule below then hides it either way.
+            If l Is Nothing Then Return 0
+
+            Return l.SLASignRequestReminderPeriod
+        End Get
+    End Property
+
+    Public ReadOnly Property ServiceType_SLASignRequestReminderPeriod_Label() As String
+        Get
+            Dim label As String = ""
+            If (Me.UserGetLabelDsc("ServiceType_SLASignRequestReminderPeriod", label)) = False Then
+                label = XperiosLanguage.GetLanguageString("SLASignRequestReminderPeriod", "SLASign Request Reminder Period")
+            End If
+            Return label
+        End Get
+    End Property
+
+    Public ReadOnly Property ServiceType_SLASignRequestReminderPeriod_Visible() As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("ServiceType_SLASignRequestReminderPeriod")
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysHidden
+                    Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysVisible
+                    Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
+                    If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display Then
+                        ' A zero period is hidden only in Display mode; edit modes still show
+                        ' it so it can be entered.
+                        If ServiceType_SLASignRequestReminderPeriod = 0 Then Return False
+                    End If
+                    Return True
+                Case Else
+                    Return False
+            End Select
+        End Get
+    End Property
+
+    <VSEditor("tblServiceType", "SignTandCsText", MaxLength:=4000)>
+    Public ReadOnly Property ServiceType_SignTandCsText() As System.String
+        Get
+            If Bootstrapper.IsDesignMode = True Then Return "(SignTandCsText Value)"
+            Dim l As LKServiceTypeViewModel = ServiceType_ServiceTypeLK
+            If l Is Nothing Then Return Nothing
+
+            Return l.SignTandCsText
+        End Get
+    End Property
+
+    Public ReadOnly Property ServiceType_SignTandCsText_Label() As String
+        Get
+            Dim label As String = ""
+            If (Me.UserGetLabelDsc("ServiceType_SignTandCsText", label)) = False Then
+                label = XperiosLanguage.GetLanguageString("SignTandCsText", "Sign Tand Cs Text")
+            End If
+            Return label
+        End Get
+    End Property
+
+    Public ReadOnly Property ServiceType_SignTandCsText_Visible() As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("ServiceType_SignTandCsText")
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysHidden
+                    Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysVisible
+                    Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
+                    If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display Then
+                        ' Nothing and "" both compare equal here, so an unresolved service
+                        ' type hides the text in Display mode.
+                        If ServiceType_SignTandCsText = "" Then Return False
+                    End If
+                    Return True
+                Case Else
+                    Return False
+            End Select
+        End Get
+    End Property
+
+    <VSEditor("tblServiceType", "Archive")>
+    Public ReadOnly Property ServiceType_Archive() As System.Boolean
+        Get
+            If Bootstrapper.IsDesignMode = True Then Return False
+            Dim l As LKServiceTypeViewModel = ServiceType_ServiceTypeLK
+            If l Is Nothing Then Return False
+
+            Return l.Archive
+        End Get
+    End Property
+
+    Public ReadOnly Property ServiceType_Archive_Label() As String
+        Get
+            Dim label As String = ""
+            If (Me.UserGetLabelDsc("ServiceType_Archive", label)) = False Then
+                ' The language key "Archive" is shared with Subject_Archive_Label, so a
+                ' translation entry for it changes both labels.
+                label = XperiosLanguage.GetLanguageString("Archive", "Archive")
+            End If
+            Return label
+        End Get
+    End Property
+
+    Public ReadOnly Property ServiceType_Archive_Visible() As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("ServiceType_Archive")
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysHidden
+                    Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysVisible
+                    Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
+                    ' Both branches return True, so the Archive flag is visible in every view
+                    ' mode under UseDefault.
+                    Select Case Me.ViewMode
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.DisplayDetails
+                            Return True
+                        Case Else
+                            Return True
+                    End Select
+                Case Else
+                    Return False
+            End Select
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Resolves the Subject lookup row in a fixed order. A parent view model of exactly type
+    ''' SubjectViewModel wins outright. After that, a missing lookup list yields Nothing.
+    ''' Otherwise the cached row is reused while its ID still matches Subject, and the matching
+    ''' list is searched only when it does not.
+    ''' </summary>
+    Public Property Subject_SubjectLK() As LKSubjectViewModel
+        Get
+            If Subject Is Nothing = False Then
+                ' GetType Is GetType matches the exact runtime type only, so a parent derived
+                ' from SubjectViewModel falls through to the list search. The parent's lookup
+                ' is returned without comparing its ID to Subject and without touching the
+                ' cache.
+                If Not Me.ParentCollection Is Nothing AndAlso Not Me.ParentCollection.ParentUpdateableViewModel Is Nothing AndAlso Me.ParentCollection.ParentUpdateableViewModel.GetType Is GetType(SubjectViewModel) Then
+                    Return DirectCast(Me.ParentCollection.ParentUpdateableViewModel, SubjectViewModel).LKSubjectViewModel
+                End If
+                ' When attached to a collection, only the collection's SubjectLK list is
+                ' consulted, never this instance's own SubjectLK. A Nothing list there means
+                ' no row can be resolved.
+                If Not Me.ParentCollection Is Nothing AndAlso Me.ParentCollection.SubjectLK Is Nothing Then
+                    Return Nothing
+                End If
+                ' A detached item with no SubjectLK list of its own cannot resolve a row and
+                ' returns Nothing.
+                If Me.ParentCollection Is Nothing AndAlso SubjectLK Is Nothing Then
+                    Return Nothing
+                End If
+                ' Subject is known to have a value here, so the ID comparison cannot yield
+                ' Nothing. A cache miss or a changed Subject triggers a linear scan that stops
+                ' at the first row with a matching ID.
+                If m_Subject_SubjectLK Is Nothing OrElse m_Subject_SubjectLK.ID <> Subject Then
+                    If Not Me.ParentCollection Is Nothing Then
+                        For Each l As LKSubjectViewModel In Me.ParentCollection.SubjectLK
+                            If l.ID = Subject Then
+                                m_Subject_SubjectLK = l
+                                Exit For
+                            End If
+                        Next
+                    Else
+                        For Each l As LKSubjectViewModel In SubjectLK
+                            If l.ID = Subject Then
+                                m_Subject_SubjectLK = l
+                                Exit For
+                            End If
+                        Next
+                    End If
+                End If
+                Return m_Subject_SubjectLK
+            Else
+                Return Nothing
+            End If
+        End Get
+        Set(value As LKSubjectViewModel)
+            ' The cache is assigned before any comparison, so passing Nothing clears the
+            ' cached row but leaves Subject untouched and marks nothing modified.
+            m_Subject_SubjectLK = value
+            If Not m_Subject_SubjectLK Is Nothing Then
+                ' With a Nothing Subject, the nullable <> comparison yields Nothing rather
+                ' than True. The next line forces it to True so that a first assignment still
+                ' counts as a change.
+                Dim isdifferent As Boolean? = Subject <> m_Subject_SubjectLK.ID
+                isdifferent = If(Subject Is Nothing, True, isdifferent)
+                ' Only a real change of ID writes Subject and raises Modified. Reassigning the
+                ' row with the same ID leaves the modified state as it was.
+                If isdifferent = True Then
+                    Subject = m_Subject_SubjectLK.ID
+                    ' An attached item reports the change through its parent collection's
+                    ' Modified flag. A detached item flags itself.
+                    If Me.Attached = True Then
+                        Me.ParentCollection.Modified = True
+                    Else
+                        Me.Modified = True
+                    End If
+                End If
+            End If
+        End Set
+    End Property
+
+    Public ReadOnly Property Subject_DisplayName() As System.String
+        Get
+            If Bootstrapper.IsDesignMode = True Then Return "(DisplayName)"
+            ' All Subject_ values go through Subject_SubjectLK, so each read may trigger the
+            ' lookup resolution and list scan when the cache does not match.
+            Dim l As LKSubjectViewModel = Subject_SubjectLK
+            If l Is Nothing Then Return Nothing
+
+            Return l.DisplayName
+        End Get
+    End Property
+
+    <VSEditor("tblSubject", "SubjectDsc", MaxLength:=30)>
+    Public ReadOnly Property Subject_SubjectDsc() As System.String
+        Get
+            If Bootstrapper.IsDesignMode = True Then Return "(SubjectDsc Value)"
+            Dim l As LKSubjectViewModel = Subject_SubjectLK
+            If l Is Nothing Then Return Nothing
+
+            Return l.SubjectDsc
+        End Get
+    End Property
+
+    Public ReadOnly Property Subject_SubjectDsc_Label() As String
+        Get
+            Dim label As String = ""
+            If (Me.UserGetLabelDsc("Subject_SubjectDsc", label)) = False Then
+                label = XperiosLanguage.GetLanguageString("SubjectDsc", "Subject")
+            End If
+            Return label
+        End Get
+    End Property
+
+    Public ReadOnly Property Subject_SubjectDsc_Visible() As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("Subject_SubjectDsc")
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysHidden
+                    Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysVisible
+                    Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
+                    If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display Then
+                        ' Covers both a missing subject lookup and an empty description, since
+                        ' Nothing equals "" in this comparison.
+                        If Subject_SubjectDsc = "" Then Return False
+                    End If
+                    Return True
+                Case Else
+                    Return False
+            End Select
+        End Get
+    End Property
+
+    <VSEditor("tblSubject", "ResourceGroup")>
+    Public ReadOnly Property Subject_ResourceGroup() As System.Nullable(Of System.Guid)
+        Get
+            ' The designer gets a non-null Guid placeholder, whereas at runtime an unresolved
+            ' subject yields a null Nullable(Of Guid).
+            If Bootstrapper.IsDesignMode = True Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
+            Dim l As LKSubjectViewModel = Subject_SubjectLK
+            If l Is Nothing Then Return Nothing
+
+            Return l.ResourceGroup
+        End Get
+    End Property
+
+    Public ReadOnly Property Subject_ResourceGroup_Label() As String
+        Get
+            Dim label As String = ""
+            If (Me.UserGetLabelDsc("Subject_ResourceGroup", label)) = False Then
+                label = XperiosLanguage.GetLanguageString("ResourceGroup", "Resource Group")
+            End If
+            Return label
+        End Get
+    End Property
+
+    Public ReadOnly Property Subject_ResourceGroup_Visible() As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("Subject_ResourceGroup")
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysHidden
+                    Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysVisible
+                    Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
+                    If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display Then
+                        ' ResourceGroup is nullable, so a missing lookup and a stored null are
+                        ' treated alike and hidden in Display mode.
+                        If Subject_ResourceGroup Is Nothing Then Return False
+                    End If
+                    Return True
+                Case Else
+                    Return False
+            End Select
+        End Get
+    End Property
+
+    <VSEditor("tblSubject", "Archive")>
+    Public ReadOnly Property Subject_Archive() As System.Boolean
+        Get
+            If Bootstrapper.IsDesignMode = True Then Return False
+            Dim l As LKSubjectViewModel = Subject_SubjectLK
+            If l Is Nothing Then Return False
+
+            Return l.Archive
+        End Get
+    End Property
+
+    Public ReadOnly Property Subject_Archive_Label() As String
+        Get
+            Dim label As String = ""
+            If (Me.UserGetLabelDsc("Subject_Archive", label)) = False Then
+                label = XperiosLanguage.GetLanguageString("Archive", "Archive")
+            End If
+            Return label
+        End Get
+    End Property
+
+    Public ReadOnly Property Subject_Archive_Visible() As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("Subject_Archive")
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysHidden
+                    Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysVisible
+                    Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
+                    Select Case Me.ViewMode
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.DisplayDetails
+                            Return True
+                        Case Else
+                            Return True
+                    End Select
+                Case Else
+                    Return False
+            End Select
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Same resolution order as Subject_SubjectLK: an exact SubsidyViewModel parent comes
+    ''' first, then a Nothing-list check. After that, the cached row is used while its ID
+    ''' matches, and otherwise the collection's list or this instance's own list is scanned.
+    ''' </summary>
+    Public Property Subsidy_SubsidyLK() As LKSubsidyViewModel
+        Get
+            If Subsidy Is Nothing = False Then
+                ' Exact type match only; a subclass of SubsidyViewModel as parent goes on to
+                ' the list search. The parent's lookup is returned without an ID check and is
+                ' not cached.
+                If Not Me.ParentCollection Is Nothing AndAlso Not Me.ParentCollection.ParentUpdateableViewModel Is Nothing AndAlso Me.ParentCollection.ParentUpdateableViewModel.GetType Is GetType(SubsidyViewModel) Then
+                    Return DirectCast(Me.ParentCollection.ParentUpdateableViewModel, SubsidyViewModel).LKSubsidyViewModel
+                End If
+                If Not Me.ParentCollection Is Nothing AndAlso Me.ParentCollection.SubsidyLK Is Nothing Then
+                    Return Nothing
+                End If
+                If Me.ParentCollection Is Nothing AndAlso SubsidyLK Is Nothing Then
+                    Return Nothing
+                End If
+                If m_Subsidy_SubsidyLK Is Nothing OrElse m_Subsidy_SubsidyLK.ID <> Subsidy Then
+                    If Not Me.ParentCollection Is Nothing Then
+                        For Each l As LKSubsidyViewModel In Me.ParentCollection.SubsidyLK
+                            If l.ID = Subsidy Then
+                                m_Subsidy_SubsidyLK = l
+                                Exit For
+                            End If
+                        Next
+                    Else
+                        For Each l As LKSubsidyViewModel In SubsidyLK
+                            If l.ID = Subsidy Then
+                                m_Subsidy_SubsidyLK = l
+                                Exit For
+                            End If
+                        Next
+                    End If
+                End If
+                Return m_Subsidy_SubsidyLK
+            Else
+                Return Nothing
+            End If
+        End Get
+        Set(value As LKSubsidyViewModel)
+            ' Assigning Nothing clears the cache only; Subsidy keeps its previous value and no
+            ' Modified flag is raised.
+            m_Subsidy_SubsidyLK = value
+            If Not m_Subsidy_SubsidyLK Is Nothing Then
+                ' Lifted comparison gives Nothing when Subsidy is Nothing, so the next line
+                ' treats that case as a change.
+                Dim isdifferent As Boolean? = Subsidy <> m_Subsidy_SubsidyLK.ID
+                isdifferent = If(Subsidy Is Nothing, True, isdifferent)
+                If isdifferent = True Then
+                    Subsidy = m_Subsidy_SubsidyLK.ID
+                    ' An attached item marks its parent collection as modified instead of
+                    ' itself.
+                    If Me.Attached = True Then
+                        Me.ParentCollection.Modified = True
+                    Else
+                        Me.Modified = True
+                    End If
+                End If
+            End If
+        End Set
+    End Property
+
+    Public ReadOnly Property Subsidy_DisplayName() As System.String
+        Get
+            If Bootstrapper.IsDesignMode = True Then Return "(DisplayName)"
+            ' Subsidy_ values read through Subsidy_SubsidyLK and inherit its Nothing result
+            ' when Subsidy is unset or no list row has a matching ID.
+            Dim l As LKSubsidyViewModel = Subsidy_SubsidyLK
+            If l Is Nothing Then Return Nothing
+
+            Return l.DisplayName
+        End Get
+    End Property
+
+    <VSEditor("tblSubsidy", "SubsidyDsc", MaxLength:=50)>
+    Public ReadOnly Property Subsidy_SubsidyDsc() As System.String
+        Get
+            If Bootstrapper.IsDesignMode = True Then Return "(SubsidyDsc Value)"
+            Dim l As LKSubsidyViewModel = Subsidy_SubsidyLK
+            If l Is Nothing Then Return Nothing
+
+            Return l.SubsidyDsc
+        End Get
+    End Property
+
+    Public ReadOnly Property Subsidy_SubsidyDsc_Label() As String
+        Get
+            Dim label As String = ""
+            If (Me.UserGetLabelDsc("Subsidy_SubsidyDsc", label)) = False Then
+                label = XperiosLanguage.GetLanguageString("SubsidyDsc", "Subsidy")
+            End If
+            Return label
+        End Get
+    End Property
+
+    Public ReadOnly Property Subsidy_SubsidyDsc_Visible() As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("Subsidy_SubsidyDsc")
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysHidden
+                    Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysVisible
+                    Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
+                    If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display Then
+                        If Subsidy_SubsidyDsc = "" Then Return False
+                    End If
+                    Return True
+                Case Else
+                    Return False
+            End Select
+        End Get
+    End Property
+
+    <VSEditor("tblSubsidy", "SubsidyFullDsc", MaxLength:=500)>
+    Public ReadOnly Property Subsidy_SubsidyFullDsc() As System.String
+        Get
+            If Bootstrapper.IsDesignMode = True Then Return "(SubsidyFullDsc Value)"
+            Dim l As LKSubsidyViewModel = Subsidy_SubsidyLK
+            If l Is Nothing Then Return Nothing
+
+            Return l.SubsidyFullDsc
+        End Get
+    End Property
+
+    Public ReadOnly Property Subsidy_SubsidyFullDsc_Label() As String
+        Get
+            Dim label As String = ""
+            If (Me.UserGetLabelDsc("Subsidy_SubsidyFullDsc", label)) = False Then
+                ' The fallback English text drops the "Dsc" suffix of the language key.
+                label = XperiosLanguage.GetLanguageString("SubsidyFullDsc", "Subsidy Full")
+            End If
+            Return label
+        End Get
+    End Property
+
+    Public ReadOnly Property Subsidy_SubsidyFullDsc_Visible() As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("Subsidy_SubsidyFullDsc")
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysHidden
+                    Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysVisible
+                    Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
+                    If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display Then
+                        If Subsidy_SubsidyFullDsc = "" Then Return False
+                    End If
+                    Return True
+                Case Else
+                    Return False
+            End Select
+        End Get
+    End Property
+
+    <VSEditor("tblSubsidy", "SchoolID")>
+    Public ReadOnly Property Subsidy_SchoolID() As System.Guid
+        Get
+            If Bootstrapper.IsDesignMode = True Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
+            Dim l As LKSubsidyViewModel = Subsidy_SubsidyLK
+            ' The return type is a non-nullable Guid, so Nothing becomes Guid.Empty. Callers
+            ' cannot tell a missing subsidy lookup apart from an empty SchoolID.
+            If l Is Nothing Then Return Nothing
+
+            Return l.SchoolID
+        End Get
+    End Property
+
+    Public ReadOnly Property Subsidy_SchoolID_Label() As String
+        Get
+            Dim label As String = ""
+            If (Me.UserGetLabelDsc("Subsidy_SchoolID", label)) = False Then
+                label = XperiosLanguage.GetLanguageString("SchoolID", "School ID")
+            End If
+            Return label
+        End Get
+    End Property
+
+    Public ReadOnly Property Subsidy_SchoolID_Visible() As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("Subsidy_SchoolID")
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysHidden
+                    Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysVisible
+                    Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
+                    ' Both branches return True, so SchoolID shows in all view modes under
+                    ' UseDefault, including when it is Guid.Empty.
+                    Select Case Me.ViewMode
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.DisplayDetails
+                            Return True
+                        Case Else
+                            Return True
+                    End Select
+                Case Else
+                    Return False
+            End Select
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' MaxLength 1 fits the single-character codes decoded in Subsidy_SubsidyType_Formatted.
+    ''' </summary>
+    <VSEditor("tblSubsidy", "SubsidyType", MaxLength:=1)>
+    Public ReadOnly Property Subsidy_SubsidyType() As System.String
+        Get
+            ' "P" is one of the two codes Subsidy_SubsidyType_Formatted decodes, so the
+            ' designer shows a decoded label.
+            If Bootstrapper.IsDesignMode = True Then Return "P"
+            Dim l As LKSubsidyViewModel = Subsidy_SubsidyLK
+            If l Is Nothing Then Return Nothing
+
+            Return l.SubsidyType
+        End Get
+    End Property
+
+    Public ReadOnly Property Subsidy_SubsidyType_Formatted() As String
+        Get
+            Dim formattedvalue As String = ""
+            ' A user-supplied formatted value takes precedence. The built-in decoding runs
+            ' only when UserGetFormattedValue returns False.
+            If (Me.UserGetFormattedValue("Subsidy_SubsidyType", formattedvalue)) = False Then
+                If Subsidy_SubsidyType Is Nothing Then
+                    formattedvalue = ""
+                Else
+                    ' The comparison is exact, so "P" gives "Percentage Subsidy" and "V" gives
+                    ' "Value Subsidy". Any other code, including lowercase, gives an empty
+                    ' string rather than the raw code.
+                    Select Case Subsidy_SubsidyType
+                        Case "P"
+                            formattedvalue = "Percentage Subsidy"
+                        Case "V"
+                            formattedvalue = "Value Subsidy"
+                        Case Else
+                            formattedvalue = ""
+                    End Select
+                End If
+            End If
+            Return formattedvalue
+        End Get
+    End Property
+
+    Public ReadOnly Property Subsidy_SubsidyType_Label() As String
+        Get
+            Dim label As String = ""
+            If (Me.UserGetLabelDsc("Subsidy_SubsidyType", label)) = False Then
+                label = XperiosLanguage.GetLanguageString("SubsidyType", "Subsidy Type")
+            End If
+            Return label
+        End Get
+    End Property
+
+    Public ReadOnly Property Subsidy_SubsidyType_Visible() As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("Subsidy_SubsidyType")
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysHidden
+                    Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysVisible
+                    Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
+                    If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display Then
+                        ' An unresolved subsidy or an empty type code hides the field in
+                        ' Display mode, because Nothing equals "" here.
+                        If Subsidy_SubsidyType = "" Then Return False
+                    End If
+                    Return True
+                Case Else
+                    Return False
+            End Select
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' The override key "Subject_SubjectDsc"-style naming is extended here with a suffix,
+    ''' giving a separate user-code visibility switch. Its default is visible in every view mode
+    ''' regardless of the actual subsidy type.
+    ''' </summary>
+    Public ReadOnly Property Subsidy_SubsidyType_PercentageSubsidy_Visible() As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("Subsidy_SubsidyType_PercentageSubsidy")
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysHidden
+                    Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysVisible
+                    Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
+                    ' No check of Subsidy_SubsidyType is made, so this stays True under
+                    ' UseDefault even for "V" subsidies or when no subsidy is set.
+                    Return True
+                Case Else
+                    Return False
+            End Select
+        End Get
+    End Property
+
+End Class

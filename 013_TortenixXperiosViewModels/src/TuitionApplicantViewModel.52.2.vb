@@ -1,0 +1,544 @@
+Imports HtmlAgilityPack
+Imports Microsoft.VisualStudio.Threading
+Imports Tortenix.Core
+Imports Tortenix.Core.DataEnums
+Imports Tortenix.Core.ViewModels
+Imports Tortenix.Xperios.Models
+Imports Zendevio.Models
+Imports Zendevio.ViewModels
+
+Partial Public Class TuitionApplicantViewModel
+    Inherits PupilActivityViewModel
+
+
+    ''' <summary>
+    ''' Performs client side code after a property has been changed within the model
+    ''' </summary>
+    ''' <param name="PropertyName"></param>
+    ''' <param name="OldValue"></param>
+    ''' <param name="SetModified"></param>
+    ''' <typeparam name="P"></typeparam>
+    Public Overrides Sub PropertyModified(Of P)(PropertyName As String, OldValue As P, Optional SetModified As Boolean = True)
+        Select Case PropertyName
+            ' These properties return before the code below runs. They never set the parent
+            ' Modified, never trigger CheckCalculationRequired and never reach the base
+            ' PropertyModified.
+            Case NameOf(m_TuitionApplicantViewModel.AdditionalInformationXML), NameOf(m_TuitionApplicantViewModel.HireInformationXML), NameOf(m_TuitionApplicantViewModel.InvoiceTransID)
+                Return
+            Case NameOf(m_TuitionApplicantModel.Activity)
+                ' Activity and venue changes rebuild the same text, for example "Piano at Main
+                ' Hall".
+                Narrative = $"{Activity_ActivityDsc} at {VenueName}"
+            Case NameOf(m_TuitionApplicantModel.VenueContactID)
+                Narrative = $"{Activity_ActivityDsc} at {VenueName}"
+            Case NameOf(m_TuitionApplicantModel.VATCode)
+                VATRate = VATCode_VATCodeLK.VATRate
+            Case NameOf(m_TuitionApplicantModel.ActivityRate)
+                ' Exit Select only leaves the Select. The modified flag, calculation check and
+                ' base call below still run.
+                If ActivityRate_ActivityRateLK Is Nothing Then Exit Select
+                ActivityPlanType = ActivityRate_ActivityRateLK.ActivityPlanType
+            Case NameOf(m_TuitionApplicantModel.TeacherID)
+                If TeacherID.HasValue Then 'loading a teacher into the record
+                    Me.LKTuitionApplicantViewModel.LKTuitionApplicantModel.TeacherFirstName = TeacherID_TeacherLK.FirstName
+                    Me.LKTuitionApplicantViewModel.LKTuitionApplicantModel.TeacherLastName = TeacherID_TeacherLK.LastName
+                Else
+                    ' With no teacher, the names are set to empty strings rather than left as they
+                    ' were.
+                    Me.LKTuitionApplicantViewModel.LKTuitionApplicantModel.TeacherFirstName = ""
+                    Me.LKTuitionApplicantViewModel.LKTuitionApplicantModel.TeacherLastName = ""
+                End If
+                ' TeacherName is raised in both branches, so clearing the teacher also refreshes
+                ' the display.
+                RaisePropertyChanged(NameOf(TeacherName))
+            Case NameOf(m_TuitionApplicantModel.StartDate)
+                'if the pupil activity is not part of the pupil activity bulk actions which sets its own academic year
+                If Not IsInActivity OrElse ItemModel.ObjectState = ObjectStateEnum.[New] Then
+                    ' Picks the earliest academic year whose YearEnd is on or after StartDate. For
+                    ' years ending at A and then B, a start date after A but not after B gives the
+                    ' year ending at B.
+                    Dim YearCheck = AcademicYearLK.Where(Function(x) x.YearEnd >= StartDate).OrderBy(Function(x) x.YearEnd).FirstOrDefault
+                    If YearCheck Is Nothing Then
+                        DisplayMessage("ValidateAsync Start Date", "You have selected an Academic Year yet to be defined")
+                        ' Restores the previous start date when no defined academic year ends on
+                        ' or after the new one. AcademicYear is left as it was.
+                        StartDate = OldValue
+                    Else
+                        AcademicYear = YearCheck.ID
+                    End If
+                End If
+
+
+                If ServiceType_InvoiceFrequency = "T" Then
+                    ' Uses AcademicYear as just set above, or the existing value when the year
+                    ' lookup was skipped, so the year step must run first.
+                    For Each Term In AcademicYearTermLK.Where(Function(x) x.AcademicYear = AcademicYear).OrderBy(Function(x) x.FromDate)
+                        ' Takes the first term, in FromDate order, whose ToDate is after
+                        ' StartDate. A start date equal to a term's ToDate falls into the next
+                        ' term. If no term qualifies, CalculationAcademicYearTerm keeps its old
+                        ' value.
+                        If StartDate < Term.ToDate Then
+                            CalculationAcademicYearTerm = Term.ID
+                            RaisePropertyChanged(NameOf(AcademicYearTerm_AcademicYearTermLK))
+                            Exit For
+                        End If
+                    Next
+                End If
+                ' Raised on every start date change, whether or not the year or term moved.
+                RaisePropertyChanged(NameOf(ActivityDate))
+        End Select
+
+        'handle updateable viewmodel as audit without modified record
+        If ParentUpdateableViewModel IsNot Nothing Then
+            If SetModified Then
+                ' In Transfer mode the parent is never flagged as modified.
+                If DisplayMode <> IPupilActivityViewModel.DisplayModeEnum.Transfer Then
+                    ParentUpdateableViewModel.Modified = True
+                End If
+            End If
+        End If
+
+        ' Runs for every property except those returned early above, and before the base handler.
+        CheckCalculationRequired(PropertyName)
+        ProcessPupilActivityViewModel?.RefreshToolBar(True)
+        MyBase.PropertyModified(PropertyName, OldValue, SetModified)
+
+    End Sub
+
+
+    ''' <summary>
+    ''' Client Side Code to process changes before any update is made
+    ''' </summary>
+    ''' <returns></returns>
+    Public Overrides Async Function BeforeUpdateProcessUserCodeAsync() As Threading.Tasks.Task(Of ServerReplyContext)
+        Return Nothing
+    End Function
+
+    ''' <summary>
+    ''' Filter the lookup list so that only rates appropriate for the activity or plan are available.
+    ''' </summary>
+    ''' <returns></returns>
+    Public Overrides Function FilterLookup(Of T)(LKName As String, LKList As List(Of T)) As List(Of T)
+        Select Case LKName
+            Case NameOf(m_TuitionApplicantViewModel.ActivityRate)
+                ' A rate passes when it is in the same ActivityPlanYear and at least one of its
+                ' three service-type flags equals the applicant's flag. Items that are not
+                ' ILKActivityRateViewModel give Nothing in the comparison and are dropped.
+                Return LKList.Where(Function(x) TryCast(x, ILKActivityRateViewModel)?.ActivityPlanYear = ActivityPlanYear AndAlso
+                                    (TryCast(x, ILKActivityRateViewModel)?.IsSchoolDirectTuitionServiceType = IsSchoolDirectTuitionServiceType OrElse
+                                    TryCast(x, ILKActivityRateViewModel)?.IsHomeDirectTuitionServiceType = IsHomeDirectTuitionServiceType OrElse
+                                   TryCast(x, ILKActivityRateViewModel)?.IsCentreDirectTuitionServiceType = IsCentreDirectTuitionServiceType)).ToList
+            Case NameOf(m_TuitionApplicantViewModel.Remission)
+                If IsCentreDirectTuitionServiceType Then
+                    ' Centre remissions are judged by IsCentreRemission, given whether an invoice
+                    ' already uses a centre remission and the centre remissions for this
+                    ' ActivityID. They must also share the applicant's AcademicYear and Fund.
+                    Return LKList.Where(Function(x) TryCast(x, ILKRemissionViewModel)?.IsCentreRemission(HasInvoiceUsingCentreRemission, LKCentreRemission.Where(Function(y) y.ActivityApplicationID = ActivityID)) = True AndAlso
+                                                    TryCast(x, ILKRemissionViewModel)?.AcademicYear = AcademicYear AndAlso
+                                                    TryCast(x, ILKRemissionViewModel)?.Fund = Fund).ToList
+                ElseIf IsSchoolDirectTuitionServiceType Then
+                    Return LKList.Where(Function(x) TryCast(x, ILKRemissionViewModel)?.IsSchoolRemission = True AndAlso
+                                                    TryCast(x, ILKRemissionViewModel)?.AcademicYear = AcademicYear AndAlso
+                                                    TryCast(x, ILKRemissionViewModel)?.Fund = Fund).ToList
+                ElseIf IsHomeDirectTuitionServiceType Then
+                    Return LKList.Where(Function(x) TryCast(x, ILKRemissionViewModel)?.IsHomeRemission = True AndAlso
+                                                    TryCast(x, ILKRemissionViewModel)?.AcademicYear = AcademicYear AndAlso
+                                                    TryCast(x, ILKRemissionViewModel)?.Fund = Fund).ToList
+                End If
+                ' When no service type matches, the result is Nothing rather than an empty list,
+                ' and the base filter is not consulted.
+                Return Nothing
+            Case NameOf(m_TuitionApplicantViewModel.Subsidy)
+                ' Only school direct tuition has subsidies, so every other service type gets
+                ' Nothing.
+                If IsSchoolDirectTuitionServiceType Then
+                    Return LKList.Where(Function(x) TryCast(x, ILKSubsidyViewModel)?.AcademicYear = AcademicYear AndAlso
+                                                    TryCast(x, ILKSubsidyViewModel)?.Fund = Fund).ToList
+                End If
+                Return Nothing
+            Case Else
+                Return MyBase.FilterLookup(LKName, LKList)
+        End Select
+    End Function
+
+
+    Private Async Function LoadSchoolDetailsAsync() As Task
+        If Not IsSchoolDirectTuitionServiceType Then Return
+        ' For a sibling added in the office at the same school, the school details are not
+        ' reloaded.
+        If DisplayMode = IPupilActivityViewModel.DisplayModeEnum.OfficeSiblingAdd AndAlso
+            SchoolID IsNot Nothing AndAlso
+            SchoolID = PrimaryVenueContact_VenueContactID_VenueContactLK.SchoolID Then
+            'check that we are not adding a pupil and room. The room is already associated to the activity.
+            Return
+        End If
+
+        ' With no school yet, dates come from the school's covenant. The null-conditional access
+        ' leaves them Nothing when there is no covenant. With a school already set, both dates are
+        ' cleared.
+        If SchoolID Is Nothing Then
+            Await PrimaryVenueContact_VenueContactID_VenueContactLK.LoadAssociatedLookupAsync("School")
+            TuitionApplicantModel.StartDate = Activity_Covenant_SchoolLK?.CovenantDate
+            TuitionApplicantModel.EndDate = Activity_Covenant_SchoolLK?.CovenantEndDate
+        Else
+            TuitionApplicantModel.StartDate = Nothing
+            TuitionApplicantModel.EndDate = Nothing
+        End If
+        ' SchoolID is overwritten only after the date branch above has tested its previous value.
+        SchoolID = VenueContact_PrimaryVenueFK_VenueContactLK.SchoolID
+        RaisePropertyChanged(NameOf(PrimaryVenueContact))
+        SchoolIDStartDateChanged = False
+    End Function
+
+
+    Public Async Function ReschedulePupilDiaryAsync() As Task(Of ServerReplyContext)
+
+        Dim httpRestClientParameters = New HttpRestClientParameters("SaveTuitionApplicantService")
+
+        'passing the request to the remote server, avoid the client side timeout of 100 seconds
+        'populate the request
+        'request the rescheduling of the events after the start date has chnaged - send the request async, don't wait for the reply
+        Dim PupilDiaryReschedulingRequest As New TuitionApplicantSaveRequest(TuitionApplicantModel) With
+               {
+               .AsyncDB = False,
+               .SetModified = False,
+               .DiaryReschedulePupilDiary_Request = New DiaryReschedulePupilDiaryRequest With {
+               .PupilActivity_ApplicationID = TuitionApplicantModel.ApplicationID,
+                .PupilActivity_Start = TuitionApplicantModel.StartDate,
+                .RestoringWithdrawal = False,
+                .RescheduleAfterChangeStart = True
+                   }
+               }
+
+        'run the update without waiting for the reply as this get handled asynchronously
+        Dim ServerPupilDiaryRescheduleASyncReply As ServerSyncReplyModel = Nothing
+        ' TryPostCallToWCF runs on a dedicated long-running thread, so the blocking post does not
+        ' hold the caller's thread. The method still awaits its completion.
+        Await Task.Factory.StartNew(
+            Sub()
+                ServerPupilDiaryRescheduleASyncReply = httpRestClientParameters.TryPostCallToWCF(PupilDiaryReschedulingRequest)
+            End Sub, TaskCreationOptions.LongRunning)
+
+        ' Callers always get Nothing. The reply captured above is not inspected.
+        Return Nothing
+
+    End Function
+
+    Public Async Function RescheduleUpdatedPupilStartDate1to1DiaryAsync() As Task(Of ServerReplyContext)
+        ' With at most one pupil, the 1-to-1 handling is skipped and the plain diary reschedule is
+        ' used instead.
+        If TuitionApplicantModel.Activity_Tuition_Pupils_1to1_ActualCount <= 1 Then
+            Return Await ReschedulePupilDiaryAsync()
+        End If
+
+        Dim httpRestClientParameters = New HttpRestClientParameters("SaveTuitionApplicantService")
+
+        'passing the request to the remote server, avoid the client side timeout of 100 seconds
+        'populate the request
+        'request the rescheduling of the events after the start date has chnaged - send the request async, don't wait for the reply
+        Dim PupilDiaryReschedulingRequest As New TuitionApplicantSaveRequest(TuitionApplicantModel) With
+               {
+               .AsyncDB = False,
+               .SetModified = False,
+               .DiaryRescheduleUpdatedPupilStartDate1to1Diary_Request = New DiaryRescheduleUpdatedPupilStartDate1to1DiaryRequest() With {
+               .PupilActivity_ApplicationID = TuitionApplicantModel.ApplicationID,
+                .PupilActivity_Start = TuitionApplicantModel.StartDate
+                   }
+               }
+
+        'run the update without waiting for the reply as this get handled asynchronously
+        Dim ServerPupilDiaryRescheduleASyncReply As ServerSyncReplyModel = Nothing
+        Await Task.Factory.StartNew(
+            Sub()
+                ServerPupilDiaryRescheduleASyncReply = httpRestClientParameters.TryPostCallToWCF(PupilDiaryReschedulingRequest)
+            End Sub, TaskCreationOptions.LongRunning)
+
+        Return Nothing
+
+    End Function
+
+    Public Async Function ReScheduleRestoredPupil1to1DiaryAsync() As Task(Of ServerReplyContext)
+        If TuitionApplicantModel.Activity_Tuition_Pupils_1to1_ActualCount <= 1 Then
+            Return Await ReschedulePupilDiaryAsync()
+        End If
+
+        Dim httpRestClientParameters = New HttpRestClientParameters("SaveTuitionApplicantService")
+
+        'passing the request to the remote server, avoid the client side timeout of 100 seconds
+        'populate the request
+        'request the rescheduling of the events after the start date has chnaged - send the request async, don't wait for the reply
+        Dim PupilDiaryReschedulingRequest As New TuitionApplicantSaveRequest(TuitionApplicantModel) With
+               {
+               .AsyncDB = False,
+               .SetModified = False,
+               .DiaryReschedulePupilDiary_Request = New DiaryReschedulePupilDiaryRequest With {
+               .PupilActivity_ApplicationID = TuitionApplicantModel.OriginalApplicationFK,
+                .PupilActivity_Start = TuitionApplicantModel.StartDate,
+                .RestoringWithdrawal = True,
+                .RescheduleAfterChangeStart = False
+                   }
+               }
+
+        'run the update without waiting for the reply as this get handled asynchronously
+        Dim ServerPupilDiaryRescheduleASyncReply As ServerSyncReplyModel = Nothing
+        Await Task.Factory.StartNew(
+            Sub()
+                ServerPupilDiaryRescheduleASyncReply = httpRestClientParameters.TryPostCallToWCF(PupilDiaryReschedulingRequest)
+            End Sub, TaskCreationOptions.LongRunning)
+
+        Return Nothing
+
+    End Function
+
+    Public Async Function Withdrawal1to1ScheduleAsync() As Task(Of ServerReplyContext)
+        'try the sequence of actions
+        Dim ServerPupilDiaryCancellationASyncReply As ServerSyncReplyModel = Nothing
+        ' Withdrawn sessions are cancelled only when more than one pupil shares the 1-to-1
+        ' activity. The diary is rescheduled afterwards in every case.
+        If TuitionApplicantModel.Activity_Tuition_Pupils_1to1_ActualCount > 1 Then
+            'update the pupil responses
+
+            Dim httpRestClientParameters = New HttpRestClientParameters("SaveTuitionApplicantService")
+
+            'passing the request to the remote server, avoid the client side timeout of 100 seconds
+            'populate the request
+            'request the rescheduling of the events after the start date has chnaged - send the request async, don't wait for the reply
+            Dim PupilDiaryCancellationRequest As New TuitionApplicantSaveRequest(TuitionApplicantModel) With
+               {
+               .AsyncDB = False,
+               .SetModified = False,
+               .DiaryCancelWithdrawnPupilSchedule_Request = New DiaryCancelWithdrawnPupilScheduleRequest With {
+               .PupilActivity_ApplicationID = TuitionApplicantModel.ApplicationID,
+                .PupilActivity_End = TuitionApplicantModel.EndDate,
+                .PupilActivity_Start = TuitionApplicantModel.StartDate
+                   }
+               }
+
+            'run the update without waiting for the reply as this get handled asynchronously
+            ServerPupilDiaryCancellationASyncReply = Nothing
+            Await Task.Factory.StartNew(
+            Sub()
+                ServerPupilDiaryCancellationASyncReply = httpRestClientParameters.TryPostCallToWCF(PupilDiaryCancellationRequest)
+            End Sub, TaskCreationOptions.LongRunning)
+        End If
+
+        'update the diary
+        Return Await ReschedulePupilDiaryAsync()
+    End Function
+
+
+    Public Async Function DefineEditStartDateAsync() As Task(Of ServerReplyContext)
+
+        Dim httpRestClientParameters = New HttpRestClientParameters("SaveTuitionApplicantService")
+
+        'passing the request to the remote server, avoid the client side timeout of 100 seconds
+        'populate the request
+        'request the rescheduling of the events after the start date has chnaged - send the request async, don't wait for the reply
+        Dim PupilDiaryEditRequest As New TuitionApplicantSaveRequest(TuitionApplicantModel) With
+               {
+               .AsyncDB = False,
+               .SetModified = False,
+               .DiaryDefineEditStartDate_Request = New DiaryDefineEditStartDateRequest() With {
+               .PupilActivity_ApplicationID = TuitionApplicantModel.OriginalApplicationFK,
+                .PupilActivity_Start = TuitionApplicantModel.StartDate
+                   }
+               }
+
+        'run the update without waiting for the reply as this get handled asynchronously
+        Dim ServerPupilDiaryEditASyncReply As ServerSyncReplyModel = Nothing
+        Await Task.Factory.StartNew(
+            Sub()
+                ServerPupilDiaryEditASyncReply = httpRestClientParameters.TryPostCallToWCF(PupilDiaryEditRequest)
+            End Sub, TaskCreationOptions.LongRunning)
+
+        'update the diary
+        Return Await ReschedulePupilDiaryAsync()
+
+    End Function
+
+
+    Public Async Function LoadAssociatedLookupHireAsync() As Task(Of ServerReplyContext)
+        'load the pupil's diary
+        Dim LoadResponse = Await LKTuitionApplicantViewModel.LoadLKTuitionApplicantAsync(New LoadLKViewModelRequest(Of LKTuitionApplicantModel) With
+                                                          {
+                                                           .ID = LKTuitionApplicantViewModel.ID
+                                                          })
+        ' A failed load returns before any properties are copied onto TuitionApplicantModel.
+        If LoadResponse.ServerResponse.ServerReplyMessage <> ServerReplyMessage.Class_ActionSuccessful Then Return LoadResponse.ServerResponse
+
+        'update the tuition applicant record in the view model with the lktuitionapplicantmodel record
+        If Not ApplyPropertyUpdatesFromModel(LKTuitionApplicantViewModel.LKTuitionApplicantModel, TuitionApplicantModel) Then
+            Return CreateClassCommandFailedServerResponse()
+        End If
+        Return CreateClassCommandUpdateSuccessfulServerResponse()
+    End Function
+
+
+    Public Async Function InitialiseHireCollectionAsync() As Task
+        If HireCollection_ActivityPlanN_Hires_List.Count > 0 Then
+            For Each LKTAViewModel In HireCollection_ActivityPlanN_Hires_List
+                If LKTAViewModel.TransferedFrom() IsNot Nothing Then
+                    'get the transferred from TA record
+                    Dim LKTARecord As LKTuitionApplicantModel = LKTAModels.
+                        FirstOrDefault(Function(x) ObjectState.Deleted <> x.ObjectState AndAlso x.ActivityID = LKTAViewModel.TransferedFrom)
+
+                    'if it doesn't exist we need to locate the information from the API
+                    If LKTARecord Is Nothing AndAlso IsTransferRequest Then
+                        ' The timeout is 1000 * 60 milliseconds, which is 60 seconds.
+                        Const RequestTimeout As Integer = 1000 * 60
+
+                        Dim httpRestClientParameters As New HttpRestClientParameters("RetrieveTuitionApplicants", RequestTimeout)
+                        LKTARecord = httpRestClientParameters.TryPostCallToWCF(Of TuitionApplicantLoadRequest, TuitionApplicantLoadReply)(
+                            New TuitionApplicantLoadRequest(
+                                SchemaCentreDBName,
+                                Nothing, Nothing, Nothing, Nothing, Nothing, Nothing,
+                                LKTAViewModel.TransferedFrom(), Nothing, Hire_ActivityPlan_ActivityPlanGuid)).TuitionApplicantModelList(0)
+                    End If
+
+                    If LKTARecord Is Nothing Then
+                        Trace.WriteLine("Failed to locate the transfer from record. Investigation is required.")
+                        ' Throwing stops the loop, so any later hires in the collection are not
+                        ' loaded.
+                        Throw New ArgumentException("Failed to locate the transfer from record. Investigation Required")
+                    End If
+
+                    Await LoadLKRecordAsync(LKTARecord, LKTAViewModel)
+                End If
+            Next
+        End If
+    End Function
+
+    Public Async Function LoadTuitionApplicantAsync() As Task(Of ServerReplyContext)
+
+        'load the pupil's diary
+        Dim LoadResponse = Await LoadTuitionApplicantModelAsync()
+        If LoadResponse.ServerReplyMessage <> ServerReplyMessage.Class_ActionSuccessful Then Return LoadResponse
+
+
+        ' School details need the model loaded first, because they read the venue and school
+        ' lookups.
+        Await LoadSchoolDetailsAsync()
+
+        ' now add the hire amount to the cost
+        Dim QChargeHireComp = HireCollection_ActivityPlanN_Cost_List.FirstOrDefault(Function(x) x.AccountID = Fund_InvoiceJournalSetup_ChargeHireCompBi)
+        ' Hire cost is added only when the cost list has an entry for the fund's hire charge
+        ' account. For example, an ActivityCost of 120 with a HireApplicationCost of 30 becomes
+        ' 150.
+        If QChargeHireComp IsNot Nothing Then
+            ActivityCost += HireApplicationCost
+        End If
+        Return New ServerReplyContext(ServerReplyMessage.Class_ActionSuccessful)
+    End Function
+
+    Private Sub PupilViewModelPropertyChanged(sender As Object, e As System.ComponentModel.PropertyChangedEventArgs)
+        Select Case e.PropertyName
+            Case NameOf(m_PupilViewModel.ContactConsentViewModelCollection)
+                ' Consent visibility follows the pupil's consent collection.
+                RaisePropertyChanged(NameOf(PupilConsentDetails_Visible))
+        End Select
+    End Sub
+
+    Public Async Function LoadTuitionApplicantRemissionEvidenceAsync() As Task(Of ServerReplyContext)
+        ' When no evidence is required, loading is skipped and success is reported.
+        If EvidenceRequired Then
+            'load the pupil's diary
+            Dim LoadResponse = Await TuitionApplicantRemission_TuitionApplicantModel_LookupContact_EvidenceViewModel.LoadEvidenceAsync(New LoadEvidenceRequest() With {.Context = TuitionApplicantRemission_TuitionApplicantModel_LookupContact_EvidenceViewModel.EvidenceContext})
+            Return LoadResponse.ServerResponse
+        End If
+        Return New ServerReplyContext(ServerReplyMessage.Class_ActionSuccessful)
+    End Function
+
+
+    ''' <summary>
+    ''' Calculate Activity Cost
+    ''' </summary>
+    ''' <returns></returns>
+    ''' <remarks></remarks>
+    Protected Friend Overrides Async Function CalculateValuesAsync() As Task(Of ServerReplyContext)
+
+        ' When ActivityCondition is false, no recalculation happens and success is reported.
+        If ActivityCondition Then
+            Return Await MyBase.CalculateValuesAsync()
+
+        End If
+        Return New ServerReplyContext(ServerReplyMessage.Class_ActionSuccessful)
+    End Function
+
+    Public Async Function LoadTuitionDiaryInfoAsync() As Task(Of ServerReplyContext)
+        'load the pupil's diary
+        Dim LoadResponse = Await LoadPupilDiaryAsync()
+        ' Diary lookups load only after the pupil's diary has loaded successfully.
+        If LoadResponse.ServerReplyMessage <> ServerReplyMessage.Class_ActionSuccessful Then Return LoadResponse
+
+        'load the lookups
+        Return Await LoadDiaryAsync(ActivityPlanYear)
+    End Function
+
+    Public Async Function LoadPupilDiaryAsync() As Task(Of ServerReplyContext)
+        ' Search and read-only views return Nothing without contacting the server.
+        If IsSearchMode Then Return Nothing
+        If IsReadOnly Then Return Nothing
+        'load the pupil's diary
+
+        Dim httpRestClientParameters = New HttpRestClientParameters("RetrieveTuitionApplicantDiary")
+
+        'using the request to the remote server, increase the client side timeout of 100 seconds - set the clientside timeout to 5 minutes to fetch the diary from a server that may be in the freezer.
+        'retrieve the tuitionapplicant from the server, avoid the client side timeout of 100 seconds
+
+        'populate the request
+        Dim RetrieveTuitionApplicantDiary As New TuitionApplicantDiaryLoadRequest(SchemaCentreDBName, ApplicationID)
+        Await TuitionApplicantModel.CreateDiaryAsync(httpRestClientParameters.TryPostCallToWCF(RetrieveTuitionApplicantDiary).PupilDiaryModelList)
+
+        ' The work days are copied only when the loaded list is non-empty. An empty load keeps the
+        ' existing Diary_ActivityPlanN_WorkDays_List.
+        If TuitionApplicantModel.Diary_WorkDaysList.Count > 0 Then
+            TuitionApplicantModel.Diary_ActivityPlanN_WorkDays_List.Clear()
+            For Each WorkDay In TuitionApplicantModel.Diary_WorkDaysList
+                TuitionApplicantModel.Diary_ActivityPlanN_WorkDays_List.Add(WorkDay)
+            Next
+        End If
+
+
+        Return New ServerReplyContext(ServerReplyMessage.Class_ActionSuccessful)
+    End Function
+
+    Public Async Function LoadDiaryAsync(ActivityPlanYear As Guid) As Task(Of ServerReplyContext)
+        'loads the events for the diary
+        DisplayProgressIcon = True
+        Await TuitionApplicantModel.Diary_DiaryEvent_DiaryViewed_LoadDiaryEventsInDiaryAsync(ActivityPlanYear)
+
+        'load the diary details
+        Dim LoadResponse = Await LKDiariesViewModel.LoadLKDiariesAsync(New LoadLKViewModelRequest(Of LKDiariesModel) With
+                                                          {.FilterFunc = Function(x) x.ActivityPlanYear = ActivityPlanYear,
+                                             .SetIsSelected = True})
+        If LoadResponse.ServerResponse.ServerReplyMessage <> ServerReplyMessage.Class_ActionSuccessful Then Return LoadResponse.ServerResponse
+
+
+        'need to fix the diary event dates and sessions, if a task has changed.
+        DisplayProgressIcon = True
+
+        'load the draw calendar by eliminating non-teaching days from the work days. Filtering the work days by teacher to clear teaching, preparation and pmt days
+        TuitionApplicantModel.Diary_ActivityPlanN_Calendar_List.Clear()
+
+        'build the draw calendar
+        Dim CalEventModels = New CalendarModel.CalendarTypeEnum() {CalendarModel.CalendarTypeEnum.Teaching}
+        Dim Calday = ActivityPlan_ActivityPlanYear_WorkdaySessionLK.WorkDayDate
+        Dim LastCalday = ActivityPlan_ActivityPlanYear_WorkdaySessionLK.LastDayOfAYTermWorkingDays(CalEventModels)
+        ' Walks one day at a time from the first work day to the last teaching working day, both
+        ' inclusive.
+        Do While Calday <= LastCalday
+            ' A Saturday takes the weekend working session when any weekend session exists.
+            ' Otherwise it is tested like every other day on the ElseIf branch.
+            If Calday.DayOfWeek = DayOfWeek.Saturday AndAlso Diary_SessionList.Any(Function(x) x.Weekend) Then
+                TuitionApplicantModel.Diary_ActivityPlanN_Calendar_List.Add(Diary_SessionList.FirstOrDefault(Function(x) x.Weekend AndAlso x.CalendarModelType = CalendarModel.CalendarTypeEnum.Working))
+            ElseIf ActivityPlan_ActivityPlanYear_WorkdaySessionLK.WorkDayList.Any(Function(x) x = Calday) AndAlso Diary_SessionList.Any(Function(x) Not x.Weekend) AndAlso LKDiariesViewModelList.Any(Function(x) x.CalendarTypeFlag AndAlso x.EventDay = Calday) Then
+                TuitionApplicantModel.Diary_ActivityPlanN_Calendar_List.Add(Diary_SessionList.FirstOrDefault(Function(x) Not x.Weekend AndAlso x.CalendarModelType = CalendarModel.CalendarTypeEnum.Working))
+            End If
+            Calday = Calday.AddDays(1)
+        Loop
+
+        DisplayProgressIcon = False
+
+        Return New ServerReplyContext(ServerReplyMessage.Class_ActionSuccessful)
+    End Function
+End Class

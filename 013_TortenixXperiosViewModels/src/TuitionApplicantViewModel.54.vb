@@ -1,0 +1,141 @@
+Imports Tortenix.Core
+Imports Tortenix.Core.ViewModels
+Imports Tortenix.Xperios.DataProxy
+Imports Tortenix.Xperios.Models
+
+Partial Public Class TuitionApplicantViewModel
+    Inherits Tortenix.Xperios.ViewModels.PupilActivityViewModel
+
+    Private m_Term1InvoiceLineID_DLInvoiceLineLK As LKDLInvoiceLineViewModel
+    Private m_HireID_HireLK As LKHireViewModel
+    Private m_PupilID_PupilLK As LKPupilViewModel
+    Private m_ProgressedFrom_TuitionApplicantLK As LKTuitionApplicantViewModel
+    Private m_TransferedFrom_TuitionApplicantLK As LKTuitionApplicantViewModel
+
+    Protected Overridable Async Function GetTerm1InvoiceLineID_DLInvoiceLineLKAsync() As Task
+        ' Nullable comparison: if either ID is null, the result is Nothing, which
+        ' GetValueOrDefault makes False, so the cached lookup is kept. A fetch happens only when
+        ' nothing is cached, or when both IDs have values and differ.
+        If (Not Me.m_Term1InvoiceLineID_DLInvoiceLineLK Is Nothing AndAlso Not (Me.m_Term1InvoiceLineID_DLInvoiceLineLK.ID <> Me.Term1InvoiceLineID).GetValueOrDefault()) Then Return
+
+        Dim oDataProxy As New DLInvoiceLineProxy(Me.UseMaster, False)
+        ' When nothing is cached, Term1InvoiceLineID must have a value, or .Value throws.
+        Dim oReply = Await oDataProxy.DLInvoiceLineLookupItemAsync(Me.Term1InvoiceLineID.Value)
+        ' On failure, any previously cached lookup stays in place and no change notification is
+        ' raised.
+        If (Not oReply.Success) Then
+            Tortenix.Core.ViewModels.BaseViewModel.DisplayErrorMessage("Lookup DLInvoiceLine", oReply.ErrorContext, Nothing)
+            Return
+        End If
+
+        Me.m_Term1InvoiceLineID_DLInvoiceLineLK = New LKDLInvoiceLineViewModel() With {.LKDLInvoiceLineModel = oReply.Model}
+        ' Notifications are raised before LookupPopulated, so listeners already see the new lookup
+        ' and display name.
+        Me.RaisePropertyChanged("Term1InvoiceLineID_DLInvoiceLineLK")
+        Me.RaisePropertyChanged("Term1InvoiceLineID_DisplayName")
+        Me.LookupPopulated("Term1InvoiceLineID_DLInvoiceLineLK")
+    End Function
+
+    Protected Overridable Async Function GetHireID_HireLKAsync() As Task
+        If (Not Me.m_HireID_HireLK Is Nothing AndAlso Not (Me.m_HireID_HireLK.ID <> Me.HireID).GetValueOrDefault()) Then Return
+
+        Dim oDataProxy As New HireProxy(Me.UseMaster, False)
+        Dim oReply = Await oDataProxy.HireLookupItemAsync(Me.HireID.Value)
+        If (Not oReply.Success) Then
+            Tortenix.Core.ViewModels.BaseViewModel.DisplayErrorMessage("Lookup Hire", oReply.ErrorContext, Nothing)
+            Return
+        End If
+
+        Me.m_HireID_HireLK = New LKHireViewModel() With {.LKHireModel = oReply.Model}
+        Me.RaisePropertyChanged("HireID_HireLK")
+        Me.RaisePropertyChanged("HireID_DisplayName")
+        Me.LookupPopulated("HireID_HireLK")
+    End Function
+
+    Protected Overridable Async Function GetPupilID_PupilLKAsync() As Task
+        If (Not Me.m_PupilID_PupilLK Is Nothing AndAlso Not (Me.m_PupilID_PupilLK.ID <> Me.PupilID).GetValueOrDefault()) Then Return
+
+        Dim oDataProxy As New PupilProxy(Me.UseMaster, False)
+        Dim oReply = Await oDataProxy.PupilLookupItemAsync(Me.PupilID.Value)
+        If (Not oReply.Success) Then
+            Tortenix.Core.ViewModels.BaseViewModel.DisplayErrorMessage("Lookup Pupil", oReply.ErrorContext, Nothing)
+            Return
+        End If
+
+        Me.m_PupilID_PupilLK = New LKPupilViewModel() With {.LKPupilModel = oReply.Model}
+        Me.RaisePropertyChanged("PupilID_PupilLK")
+        Me.RaisePropertyChanged("PupilID_DisplayName")
+        Me.LookupPopulated("PupilID_PupilLK")
+    End Function
+
+    Protected Overridable Async Function GetProgressedFrom_TuitionApplicantLKAsync() As Task
+        If (Not Me.m_ProgressedFrom_TuitionApplicantLK Is Nothing AndAlso Not (Me.m_ProgressedFrom_TuitionApplicantLK.ID <> Me.ProgressedFrom).GetValueOrDefault()) Then Return
+
+        Dim oDataProxy As New TuitionApplicantProxy(Me.UseMaster, False)
+        Dim oReply = Await oDataProxy.TuitionApplicantLookupItemAsync(Me.ProgressedFrom.Value)
+        If (Not oReply.Success) Then
+            Tortenix.Core.ViewModels.BaseViewModel.DisplayErrorMessage("Lookup TuitionApplicant", oReply.ErrorContext, Nothing)
+            Return
+        End If
+
+        Me.m_ProgressedFrom_TuitionApplicantLK = New LKTuitionApplicantViewModel() With {.LKTuitionApplicantModel = oReply.Model}
+        Me.RaisePropertyChanged("ProgressedFrom_TuitionApplicantLK")
+        Me.RaisePropertyChanged("ProgressedFrom_DisplayName")
+        Me.LookupPopulated("ProgressedFrom_TuitionApplicantLK")
+    End Function
+
+    Protected Overridable Async Function GetTransferedFrom_TuitionApplicantLKAsync() As Task
+        If (Not Me.m_TransferedFrom_TuitionApplicantLK Is Nothing AndAlso Not (Me.m_TransferedFrom_TuitionApplicantLK.ID <> Me.TransferedFrom).GetValueOrDefault()) Then Return
+
+        Dim oDataProxy As New TuitionApplicantProxy(Me.UseMaster, False)
+        Dim oReply = Await oDataProxy.TuitionApplicantLookupItemAsync(Me.TransferedFrom.Value)
+        If (Not oReply.Success) Then
+            Tortenix.Core.ViewModels.BaseViewModel.DisplayErrorMessage("Lookup TuitionApplicant", oReply.ErrorContext, Nothing)
+            Return
+        End If
+
+        Me.m_TransferedFrom_TuitionApplicantLK = New LKTuitionApplicantViewModel() With {.LKTuitionApplicantModel = oReply.Model}
+        Me.RaisePropertyChanged("TransferedFrom_TuitionApplicantLK")
+        Me.RaisePropertyChanged("TransferedFrom_DisplayName")
+        Me.LookupPopulated("TransferedFrom_TuitionApplicantLK")
+    End Function
+
+
+    Friend Overrides Async Function ValidateAsync() As Task(Of ServerReplyContext)
+
+        ' Only active ("A") records are checked. A null FinishDate passes. If StartDate or YearEnd
+        ' is null, that comparison gives Nothing, which If treats as False, so that bound is
+        ' skipped. Dates equal to either bound are accepted.
+        If (Me.Status = "A" AndAlso
+        Not Me.FinishDate Is Nothing AndAlso
+        (Me.FinishDate < Me.StartDate OrElse
+        Me.FinishDate > Me.AcademicYear_AcademicYearLK.YearEnd)) Then
+            Dim oReply As New ServerReplyContext
+            oReply.SetError("ValidateAsync Tuition", "The finish date must be on or after the start date and before the year end", "")
+            Return oReply
+        End If
+
+        ' Base validation runs only after the date rule passes, so a date error is returned on its
+        ' own.
+        Return Await MyBase.ValidateAsync()
+    End Function
+
+    Public Async Function EnsureItemAndHireLoadedAsync() As Task(Of ServerReplyContext)
+        Dim oReply As ServerReplyContext = Await Me.EnsureItemLoadedAsync()
+
+        ' When a hire view model exists, its reply replaces the item-load reply, so an item-load
+        ' failure is not returned in that case.
+        If (Not Me.HireViewModel Is Nothing) Then
+            oReply = Await Me.HireViewModel.EnsureItemLoadedAsync()
+            If (Not oReply.Success) Then
+                ' The error is shown here, and the caller receives a new reply instead of the
+                ' failed one.
+                Tortenix.Core.ViewModels.BaseViewModel.DisplayErrorMessage("Get Hire Record", oReply.ErrorContext, Nothing)
+                Return New CommandReplyContext(True)
+            End If
+        End If
+
+        Return oReply
+    End Function
+
+End Class

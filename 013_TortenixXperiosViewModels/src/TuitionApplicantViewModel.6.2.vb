@@ -1,0 +1,783 @@
+Imports Tortenix.Xperios.Client
+Imports Tortenix.Xperios.Core
+Imports Tortenix.Xperios.Models
+Partial Public Class TuitionApplicantViewModel
+    Inherits PupilActivityViewModel
+
+    ''' <summary>
+    ''' Read-only display members for fields of the linked first-term invoice line, the gender and
+    ''' the hire. Each *_Visible property follows one rule. An explicit Hide or Show from
+    ''' UserCodeCheckVisibility wins. Any enum value other than Hide, Show or Notspecified hides the
+    ''' field. Notspecified falls back to a per-field default. The SourceType_* flags below have no
+    ''' value check, so they show whenever nothing is specified.
+    ''' </summary>
+    Public ReadOnly Property Term1InvoiceLineID_SourceType_DeliveryCharge_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("Term1InvoiceLineID_SourceType_DeliveryCharge")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified : Return True
+                ' Reached only for an enum value outside the three handled cases; the field stays
+                ' hidden.
+                Case Else : Return False
+            End Select
+        End Get
+    End Property
+
+    Public ReadOnly Property Term1InvoiceLineID_SourceType_GroupMembership_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("Term1InvoiceLineID_SourceType_GroupMembership")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified : Return True
+                Case Else : Return False
+            End Select
+        End Get
+    End Property
+
+    Public ReadOnly Property Term1InvoiceLineID_SourceType_ExamCertificateCost_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("Term1InvoiceLineID_SourceType_ExamCertificateCost")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified : Return True
+                Case Else : Return False
+            End Select
+        End Get
+    End Property
+
+    Public ReadOnly Property Term1InvoiceLineID_SourceType_ResourcePurchase_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("Term1InvoiceLineID_SourceType_ResourcePurchase")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified : Return True
+                Case Else : Return False
+            End Select
+        End Get
+    End Property
+
+    Public ReadOnly Property Term1InvoiceLineID_SourceType_HireCharge_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("Term1InvoiceLineID_SourceType_HireCharge")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified : Return True
+                Case Else : Return False
+            End Select
+        End Get
+    End Property
+
+    Public ReadOnly Property Term1InvoiceLineID_SourceType_SchoolContract_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("Term1InvoiceLineID_SourceType_SchoolContract")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified : Return True
+                Case Else : Return False
+            End Select
+        End Get
+    End Property
+
+    Public ReadOnly Property Term1InvoiceLineID_SourceType_TuitionSubsidy_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("Term1InvoiceLineID_SourceType_TuitionSubsidy")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified : Return True
+                Case Else : Return False
+            End Select
+        End Get
+    End Property
+
+    Public ReadOnly Property Term1InvoiceLineID_SourceType_HireSubsidy_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("Term1InvoiceLineID_SourceType_HireSubsidy")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified : Return True
+                Case Else : Return False
+            End Select
+        End Get
+    End Property
+
+    <VSEditor("tblDLInvoiceLine", "SourceID")>
+    Public ReadOnly Property Term1InvoiceLineID_SourceID() As System.Nullable(Of System.Guid)
+        Get
+            ' The design-mode branch returns before Term1InvoiceLineID_DLInvoiceLineLK is read, so
+            ' the designer can render without a loaded invoice line. The same guard appears on
+            ' every value property in this class.
+            If Bootstrapper.IsDesignMode Then
+                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
+            End If
+            ' The null-conditional access means a missing invoice line yields Nothing rather than
+            ' throwing.
+            Return Term1InvoiceLineID_DLInvoiceLineLK?.SourceID
+        End Get
+    End Property
+
+    Public ReadOnly Property Term1InvoiceLineID_SourceID_Label As String
+        Get
+            Dim dsc As String = ""
+            ' The user override is keyed by the full property prefix
+            ' ("Term1InvoiceLineID_SourceID"). The language lookup uses only the bare column name,
+            ' so every property named SourceID shares one translation. "Source ID" is used when no
+            ' translation exists.
+            If Not UserGetLabelDsc("Term1InvoiceLineID_SourceID", dsc) Then dsc = XperiosLanguage.GetLanguageString("SourceID", "Source ID")
+            Return dsc
+        End Get
+    End Property
+
+    Public ReadOnly Property Term1InvoiceLineID_SourceID_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("Term1InvoiceLineID_SourceID")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                ' With no user setting, visibility depends on ViewMode. Only
+                ' PrimaryKeyState.Undefined hides an empty value; every other mode shows the field
+                ' even when it is empty.
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                    Select Case ViewMode
+                        Case PrimaryKeyState.Undefined
+                            ' An absent invoice line and an invoice line with no SourceID both
+                            ' give Nothing here, so both hide the field in Undefined mode.
+                            If Me.Term1InvoiceLineID_SourceID Is Nothing Then
+                                Return False
+                            End If
+                            Return True
+                        Case Else : Return True
+                    End Select
+                ' An enum value outside Hide, Show and Notspecified hides the field.
+                Case Else : Return False
+            End Select
+        End Get
+    End Property
+
+    <VSEditor("tblDLInvoiceLine", "ActivityRate")>
+    Public ReadOnly Property Term1InvoiceLineID_ActivityRate() As System.Nullable(Of System.Guid)
+        Get
+            If Bootstrapper.IsDesignMode Then
+                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
+            End If
+            Return Term1InvoiceLineID_DLInvoiceLineLK?.ActivityRate
+        End Get
+    End Property
+
+    Public ReadOnly Property Term1InvoiceLineID_ActivityRate_Label As String
+        Get
+            Dim dsc As String = ""
+            If Not UserGetLabelDsc("Term1InvoiceLineID_ActivityRate", dsc) Then dsc = XperiosLanguage.GetLanguageString("ActivityRate", "Activity Rate")
+            Return dsc
+        End Get
+    End Property
+
+    Public ReadOnly Property Term1InvoiceLineID_ActivityRate_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("Term1InvoiceLineID_ActivityRate")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                    Select Case ViewMode
+                        Case PrimaryKeyState.Undefined
+                            If Me.Term1InvoiceLineID_ActivityRate Is Nothing Then
+                                Return False
+                            End If
+                            Return True
+                        Case Else : Return True
+                    End Select
+                Case Else : Return False
+            End Select
+        End Get
+    End Property
+
+    <VSEditor("tblDLInvoiceLine", "PupilID")>
+    Public ReadOnly Property Term1InvoiceLineID_PupilID() As System.Nullable(Of System.Guid)
+        Get
+            If Bootstrapper.IsDesignMode Then
+                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
+            End If
+            Return Term1InvoiceLineID_DLInvoiceLineLK?.PupilID
+        End Get
+    End Property
+
+    Public ReadOnly Property Term1InvoiceLineID_PupilID_Label As String
+        Get
+            Dim dsc As String = ""
+            If Not UserGetLabelDsc("Term1InvoiceLineID_PupilID", dsc) Then dsc = XperiosLanguage.GetLanguageString("PupilID", "Pupil ID")
+            Return dsc
+        End Get
+    End Property
+
+    Public ReadOnly Property Term1InvoiceLineID_PupilID_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("Term1InvoiceLineID_PupilID")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                    Select Case ViewMode
+                        Case PrimaryKeyState.Undefined
+                            If Me.Term1InvoiceLineID_PupilID Is Nothing Then
+                                Return False
+                            End If
+                            Return True
+                        Case Else : Return True
+                    End Select
+                Case Else : Return False
+            End Select
+        End Get
+    End Property
+
+    <VSEditor("tblDLInvoiceLine", "PaidValue")>
+    Public ReadOnly Property Term1InvoiceLineID_PaidValue() As System.Decimal
+        Get
+            If Bootstrapper.IsDesignMode Then
+                Return 1D
+            End If
+            ' A missing invoice line gives 0D instead of Nothing, because the property type is a
+            ' non-nullable Decimal.
+            Return If(Term1InvoiceLineID_DLInvoiceLineLK?.PaidValue, 0D)
+        End Get
+    End Property
+
+    Public ReadOnly Property Term1InvoiceLineID_PaidValue_Formatted As String
+        Get
+            Dim [nothing] As String = ""
+            ' "{0:c}" with no format provider uses the current culture, not the UI culture that
+            ' the date fields below use. For example, 1234.5 becomes "1,234.50" with that
+            ' culture's currency symbol and separators. A user-supplied formatted value replaces
+            ' this entirely.
+            If Not UserGetFormattedValue("Term1InvoiceLineID_PaidValue", [nothing]) Then [nothing] = String.Format("{0:c}", Term1InvoiceLineID_PaidValue)
+            Return [nothing]
+        End Get
+    End Property
+
+    Public ReadOnly Property Term1InvoiceLineID_PaidValue_Label As String
+        Get
+            Dim dsc As String = ""
+            If Not UserGetLabelDsc("Term1InvoiceLineID_PaidValue", dsc) Then dsc = XperiosLanguage.GetLanguageString("PaidValue", "Paid Value")
+            Return dsc
+        End Get
+    End Property
+
+    Public ReadOnly Property Term1InvoiceLineID_PaidValue_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("Term1InvoiceLineID_PaidValue")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                    Select Case ViewMode
+                        Case PrimaryKeyState.Undefined
+                            ' Because a missing invoice line is coalesced to 0, this test cannot
+                            ' tell "no invoice line" from "paid nothing". Both hide the field in
+                            ' Undefined mode.
+                            If Me.Term1InvoiceLineID_PaidValue = 0 Then
+                                Return False
+                            End If
+                            Return True
+                        Case Else : Return True
+                    End Select
+                Case Else : Return False
+            End Select
+        End Get
+    End Property
+
+    <VSEditor("tblDLInvoiceLine", "Reference", MaxLength:=100)>
+    Public ReadOnly Property Term1InvoiceLineID_Reference() As System.String
+        Get
+            If Bootstrapper.IsDesignMode Then
+                Return "(Reference Value)"
+            End If
+            ' The value is Nothing when there is no invoice line.
+            Return Term1InvoiceLineID_DLInvoiceLineLK?.Reference
+        End Get
+    End Property
+
+    Public ReadOnly Property Term1InvoiceLineID_Reference_Label As String
+        Get
+            Dim dsc As String = ""
+            If Not UserGetLabelDsc("Term1InvoiceLineID_Reference", dsc) Then dsc = XperiosLanguage.GetLanguageString("Reference", "Reference")
+            Return dsc
+        End Get
+    End Property
+
+    Public ReadOnly Property Term1InvoiceLineID_Reference_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("Term1InvoiceLineID_Reference")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                    Select Case ViewMode
+                        Case PrimaryKeyState.Undefined
+                            ' VB string "=" treats Nothing as equal to "". A missing invoice line,
+                            ' a Nothing Reference and an empty Reference all hide the field here.
+                            If Me.Term1InvoiceLineID_Reference = "" Then
+                                Return False
+                            End If
+                            Return True
+                        Case Else : Return True
+                    End Select
+                Case Else : Return False
+            End Select
+        End Get
+    End Property
+
+    <VSEditor("tblGender", "GenderDsc", MaxLength:=30)>
+    Public ReadOnly Property Gender_GenderDsc() As System.String
+        Get
+            If Bootstrapper.IsDesignMode Then
+                Return "(GenderDsc Value)"
+            End If
+            ' The value is Nothing when Gender_GenderLK is not loaded.
+            Return Gender_GenderLK?.GenderDsc
+        End Get
+    End Property
+
+    Public ReadOnly Property Gender_GenderDsc_Label As String
+        Get
+            Dim dsc As String = ""
+            If Not UserGetLabelDsc("Gender_GenderDsc", dsc) Then dsc = XperiosLanguage.GetLanguageString("GenderDsc", "Gender")
+            Return dsc
+        End Get
+    End Property
+
+    Public ReadOnly Property Gender_GenderDsc_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("Gender_GenderDsc")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                    Select Case ViewMode
+                        Case PrimaryKeyState.Undefined
+                            ' Nothing and "" compare equal under VB string "=", so a missing
+                            ' gender record hides this field too.
+                            If Me.Gender_GenderDsc = "" Then
+                                Return False
+                            End If
+                            Return True
+                        Case Else : Return True
+                    End Select
+                Case Else : Return False
+            End Select
+        End Get
+    End Property
+
+    <VSEditor("tblGender", "SelfIdentify")>
+    Public ReadOnly Property Gender_SelfIdentify() As System.Boolean
+        Get
+            If Bootstrapper.IsDesignMode Then
+                Return False
+            End If
+            ' A missing gender record reads as False, which cannot be told apart from a stored
+            ' False.
+            Return If(Gender_GenderLK?.SelfIdentify, False)
+        End Get
+    End Property
+
+    Public ReadOnly Property Gender_SelfIdentify_Label As String
+        Get
+            Dim dsc As String = ""
+            If Not UserGetLabelDsc("Gender_SelfIdentify", dsc) Then dsc = XperiosLanguage.GetLanguageString("SelfIdentify", "Self Identify")
+            Return dsc
+        End Get
+    End Property
+
+    Public ReadOnly Property Gender_SelfIdentify_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("Gender_SelfIdentify")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                ' With no user setting, this flag is shown in every ViewMode. A False value is not
+                ' treated as empty, unlike the value checks on the other fields.
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                    Select Case ViewMode
+                        Case Else : Return True
+                    End Select
+                Case Else : Return False
+            End Select
+        End Get
+    End Property
+
+    <VSEditor("tblGender", "Pronoun", MaxLength:=50)>
+    Public ReadOnly Property Gender_Pronoun() As System.String
+        Get
+            If Bootstrapper.IsDesignMode Then
+                Return "(Pronoun Value)"
+            End If
+            Return Gender_GenderLK?.Pronoun
+        End Get
+    End Property
+
+    Public ReadOnly Property Gender_Pronoun_Label As String
+        Get
+            Dim dsc As String = ""
+            If Not UserGetLabelDsc("Gender_Pronoun", dsc) Then dsc = XperiosLanguage.GetLanguageString("Pronoun", "Pronoun")
+            Return dsc
+        End Get
+    End Property
+
+    Public ReadOnly Property Gender_Pronoun_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("Gender_Pronoun")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                    Select Case ViewMode
+                        Case PrimaryKeyState.Undefined
+                            ' Nothing and "" compare equal here, so both an unset pronoun and a
+                            ' missing gender record hide the field in Undefined mode.
+                            If Me.Gender_Pronoun = "" Then
+                                Return False
+                            End If
+                            Return True
+                        Case Else : Return True
+                    End Select
+                Case Else : Return False
+            End Select
+        End Get
+    End Property
+
+    Public ReadOnly Property Gender_Archive_Label As String
+        Get
+            Dim dsc As String = ""
+            If Not UserGetLabelDsc("Gender_Archive", dsc) Then dsc = XperiosLanguage.GetLanguageString("Archive", "Archive")
+            Return dsc
+        End Get
+    End Property
+
+    Public ReadOnly Property Gender_Archive_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("Gender_Archive")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                ' The archive flag is shown in every ViewMode when no user setting applies.
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                    Select Case ViewMode
+                        Case Else : Return True
+                    End Select
+                Case Else : Return False
+            End Select
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Await this before reading the HireID_* properties synchronously. They all read HireID_HireLK
+    ''' through "?." and fall back to Nothing, False or MinValue while it is Nothing. The awaited
+    ''' result is discarded.
+    ''' </summary>
+    Public Async Function EnsureHireID_HireLKLoadedAsync() As Task
+        Await HireID_HireLKAsync ' ensure the property is populated without needing to call it. This can be used within a LoadValidateCode target
+    End Function
+
+    <VSEditor("tblHire", "ApplicationDateTime")>
+    Public ReadOnly Property HireID_ApplicationDateTime() As System.DateTime
+        Get
+            If Bootstrapper.IsDesignMode Then
+                Return CDate("01-Jan-2000")
+            End If
+            ' DateTime.MinValue stands in for "no hire", because this property is not nullable.
+            ' The visibility rule below relies on that fallback.
+            Return If(HireID_HireLK?.ApplicationDateTime, DateTime.MinValue)
+        End Get
+    End Property
+
+    Public ReadOnly Property HireID_ApplicationDateTime_Formatted As String
+        Get
+            Dim [nothing] As String = ""
+            ' The date fields use CurrentUICulture, so month abbreviations follow the UI language.
+            ' "dd-MMM-yy" gives a two-digit day, an abbreviated month name and a two-digit year.
+            ' When the field is shown outside Undefined mode with no hire loaded, the MinValue
+            ' fallback is formatted like any other date.
+            If Not UserGetFormattedValue("HireID_ApplicationDateTime", [nothing]) Then [nothing] = String.Format(System.Threading.Thread.CurrentThread.CurrentUICulture, "{0:dd-MMM-yy}", HireID_ApplicationDateTime)
+            Return [nothing]
+        End Get
+    End Property
+
+    Public ReadOnly Property HireID_ApplicationDateTime_Label As String
+        Get
+            Dim dsc As String = ""
+            If Not UserGetLabelDsc("HireID_ApplicationDateTime", dsc) Then dsc = XperiosLanguage.GetLanguageString("ApplicationDateTime", "Application Date Time")
+            Return dsc
+        End Get
+    End Property
+
+    Public ReadOnly Property HireID_ApplicationDateTime_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("HireID_ApplicationDateTime")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                    Select Case ViewMode
+                        Case PrimaryKeyState.Undefined
+                            ' Comparing against MinValue detects the fallback above. A stored
+                            ' value equal to MinValue would also be hidden in Undefined mode.
+                            If Me.HireID_ApplicationDateTime = DateTime.MinValue Then
+                                Return False
+                            End If
+                            Return True
+                        Case Else : Return True
+                    End Select
+                Case Else : Return False
+            End Select
+        End Get
+    End Property
+
+    <VSEditor("tblHire", "OfferDate")>
+    Public ReadOnly Property HireID_OfferDate() As System.Nullable(Of System.DateTime)
+        Get
+            If Bootstrapper.IsDesignMode Then
+                Return CDate("01-Jan-2000")
+            End If
+            ' Nothing means either no hire or no offer date; the two cases are not told apart.
+            Return HireID_HireLK?.OfferDate
+        End Get
+    End Property
+
+    Public ReadOnly Property HireID_OfferDate_Formatted As String
+        Get
+            Dim [nothing] As String = ""
+            If Not UserGetFormattedValue("HireID_OfferDate", [nothing]) Then
+                ' The HasValue check keeps an unset offer date as "" rather than formatting
+                ' Nothing. With a user-supplied format, that format is returned even when there is
+                ' no date.
+                If Me.HireID_OfferDate.HasValue Then
+                    [nothing] = String.Format(System.Threading.Thread.CurrentThread.CurrentUICulture, "{0:dd-MMM-yy}", HireID_OfferDate)
+                End If
+            End If
+            Return [nothing]
+        End Get
+    End Property
+
+    Public ReadOnly Property HireID_OfferDate_Label As String
+        Get
+            Dim dsc As String = ""
+            If Not UserGetLabelDsc("HireID_OfferDate", dsc) Then dsc = XperiosLanguage.GetLanguageString("OfferDate", "Offer Date")
+            Return dsc
+        End Get
+    End Property
+
+    Public ReadOnly Property HireID_OfferDate_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("HireID_OfferDate")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                    Select Case ViewMode
+                        Case PrimaryKeyState.Undefined
+                            If Me.HireID_OfferDate Is Nothing Then
+                                Return False
+                            End If
+                            Return True
+                        Case Else : Return True
+                    End Select
+                Case Else : Return False
+            End Select
+        End Get
+    End Property
+
+    <VSEditor("tblHire", "AcceptedDate")>
+    Public ReadOnly Property HireID_AcceptedDate() As System.Nullable(Of System.DateTime)
+        Get
+            If Bootstrapper.IsDesignMode Then
+                Return CDate("01-Jan-2000")
+            End If
+            Return HireID_HireLK?.AcceptedDate
+        End Get
+    End Property
+
+    Public ReadOnly Property HireID_AcceptedDate_Formatted As String
+        Get
+            Dim [nothing] As String = ""
+            If Not UserGetFormattedValue("HireID_AcceptedDate", [nothing]) Then
+                ' As with OfferDate, an unset accepted date gives "" unless the user supplies a
+                ' formatted value.
+                If Me.HireID_AcceptedDate.HasValue Then
+                    [nothing] = String.Format(System.Threading.Thread.CurrentThread.CurrentUICulture, "{0:dd-MMM-yy}", HireID_AcceptedDate)
+                End If
+            End If
+            Return [nothing]
+        End Get
+    End Property
+
+    Public ReadOnly Property HireID_AcceptedDate_Label As String
+        Get
+            Dim dsc As String = ""
+            If Not UserGetLabelDsc("HireID_AcceptedDate", dsc) Then dsc = XperiosLanguage.GetLanguageString("AcceptedDate", "Accepted Date")
+            Return dsc
+        End Get
+    End Property
+
+    Public ReadOnly Property HireID_AcceptedDate_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("HireID_AcceptedDate")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                    Select Case ViewMode
+                        Case PrimaryKeyState.Undefined
+                            If Me.HireID_AcceptedDate Is Nothing Then
+                                Return False
+                            End If
+                            Return True
+                        Case Else : Return True
+                    End Select
+                Case Else : Return False
+            End Select
+        End Get
+    End Property
+
+    <VSEditor("tblHire", "FinishDate")>
+    Public ReadOnly Property HireID_FinishDate() As System.Nullable(Of System.DateTime)
+        Get
+            If Bootstrapper.IsDesignMode Then
+                Return CDate("01-Jan-2000")
+            End If
+            Return HireID_HireLK?.FinishDate
+        End Get
+    End Property
+
+    Public ReadOnly Property HireID_FinishDate_Formatted As String
+        Get
+            Dim [nothing] As String = ""
+            If Not UserGetFormattedValue("HireID_FinishDate", [nothing]) Then
+                ' An unset finish date gives "" unless a user-formatted value is supplied.
+                If Me.HireID_FinishDate.HasValue Then
+                    [nothing] = String.Format(System.Threading.Thread.CurrentThread.CurrentUICulture, "{0:dd-MMM-yy}", HireID_FinishDate)
+                End If
+            End If
+            Return [nothing]
+        End Get
+    End Property
+
+    Public ReadOnly Property HireID_FinishDate_Label As String
+        Get
+            Dim dsc As String = ""
+            If Not UserGetLabelDsc("HireID_FinishDate", dsc) Then dsc = XperiosLanguage.GetLanguageString("FinishDate", "Finish Date")
+            Return dsc
+        End Get
+    End Property
+
+    Public ReadOnly Property HireID_FinishDate_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("HireID_FinishDate")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                    Select Case ViewMode
+                        Case PrimaryKeyState.Undefined
+                            If Me.HireID_FinishDate Is Nothing Then
+                                Return False
+                            End If
+                            Return True
+                        Case Else : Return True
+                    End Select
+                Case Else : Return False
+            End Select
+        End Get
+    End Property
+
+    <VSEditor("tblHire", "StartDate")>
+    Public ReadOnly Property HireID_StartDate() As System.Nullable(Of System.DateTime)
+        Get
+            If Bootstrapper.IsDesignMode Then
+                Return CDate("01-Jan-2000")
+            End If
+            Return HireID_HireLK?.StartDate
+        End Get
+    End Property
+
+    Public ReadOnly Property HireID_StartDate_Formatted As String
+        Get
+            Dim [nothing] As String = ""
+            If Not UserGetFormattedValue("HireID_StartDate", [nothing]) Then
+                ' An unset start date gives "" unless a user-formatted value is supplied.
+                If Me.HireID_StartDate.HasValue Then
+                    [nothing] = String.Format(System.Threading.Thread.CurrentThread.CurrentUICulture, "{0:dd-MMM-yy}", HireID_StartDate)
+                End If
+            End If
+            Return [nothing]
+        End Get
+    End Property
+
+    Public ReadOnly Property HireID_StartDate_Label As String
+        Get
+            Dim dsc As String = ""
+            If Not UserGetLabelDsc("HireID_StartDate", dsc) Then dsc = XperiosLanguage.GetLanguageString("StartDate", "Start Date")
+            Return dsc
+        End Get
+    End Property
+
+    Public ReadOnly Property HireID_StartDate_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("HireID_StartDate")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                    Select Case ViewMode
+                        Case PrimaryKeyState.Undefined
+                            If Me.HireID_StartDate Is Nothing Then
+                                Return False
+                            End If
+                            Return True
+                        Case Else : Return True
+                    End Select
+                Case Else : Return False
+            End Select
+        End Get
+    End Property
+
+    <VSEditor("tblHire", "ServiceType")>
+    Public ReadOnly Property HireID_ServiceType() As System.Guid
+        Get
+            If Bootstrapper.IsDesignMode Then
+                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
+            End If
+            ' ServiceType is non-nullable, so a missing hire is replaced with Guid.Empty rather
+            ' than Nothing.
+            Return If(HireID_HireLK?.ServiceType, Guid.Empty)
+        End Get
+    End Property
+
+    Public ReadOnly Property HireID_ServiceType_Label As String
+        Get
+            Dim dsc As String = ""
+            If Not UserGetLabelDsc("HireID_ServiceType", dsc) Then dsc = XperiosLanguage.GetLanguageString("ServiceType", "Service Type")
+            Return dsc
+        End Get
+    End Property
+
+    Public ReadOnly Property HireID_ServiceType_Visible As Boolean
+        Get
+            Select Case UserCodeCheckVisibility("HireID_ServiceType")
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                ' ServiceType has no empty-value check; with no user setting it is visible in
+                ' every ViewMode.
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                    Select Case ViewMode
+                        Case Else : Return True
+                    End Select
+                Case Else : Return False
+            End Select
+        End Get
+    End Property
+
+    <VSEditor("tblHire", "LedgerCode")>
+    Public ReadOnly Property HireID_LedgerCode() As System.Nullable(Of System.Guid)
+        Get
+            If Bootstrapper.IsDesignMode Then
+                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
+            End If
+            ' The value is Nothing when there is no hire or no ledger code.
+            Return HireID_HireLK?.LedgerCode
+        End Get
+    End Property
+
+    Public ReadOnly Property HireID_LedgerCode_Label As String
+        Get
+            Dim dsc As String = ""
+            If Not UserGetLabelDsc("HireID_LedgerCode", dsc) Then dsc = XperiosLanguage.GetLanguageString("LedgerCode", "Ledger Code")
+            Return dsc
+        End Get
+    End Property
+
+End Class

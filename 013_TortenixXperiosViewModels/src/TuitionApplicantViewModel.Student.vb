@@ -1,0 +1,3 @@
+Partial Public Class TuitionApplicantViewModel
+  Inherits PupilActivityViewModel
+End Class

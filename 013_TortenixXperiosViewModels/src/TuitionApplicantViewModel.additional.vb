@@ -1,0 +1,848 @@
+Imports System
+
+Imports System.ComponentModel
+
+Imports System.Threading
+
+
+Imports Tortenix.Xperios.Core
+
+'/ Class: TuitionApplicantViewModel
+Partial Public Class TuitionApplicantViewModel
+  Inherits PupilActivityViewModel
+
+  Public ReadOnly Property TransferedFrom_Bursary2Amt_Visible As Boolean
+    Get
+      ' A user-code Hide or Show overrides the default. Only Notspecified falls through to the
+      ' value test, and any other enum value hides the field.
+      Select Case UserCodeCheckVisibility("TransferedFrom_Bursary2Amt")
+        Case TortenixCoreEnums.CheckVisibilityEnum.Hide
+          Return False
+        Case TortenixCoreEnums.CheckVisibilityEnum.Show
+          Return True
+        Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+          ' Only ViewMode 0 hides a zero amount. In every other view mode the field shows even
+          ' when it is 0.
+          If Me.ViewMode = 0 Then
+            If Me.TransferedFrom_Bursary2Amt = 0 Then Return False
+          End If
+          Return True
+        Case Else
+          ' An enum value other than Hide, Show or Notspecified hides the field rather than
+          ' showing it.
+          Return False
+      End Select
+    End Get
+  End Property
+
+  <VSEditor("tblTuitionApplicant", "Remission")>
+  Public ReadOnly Property TransferedFrom_Remission As Guid?
+    Get
+      ' The designer gets fixed sample values, so bound controls render with content and pass the
+      ' visibility tests without data.
+      If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
+      ' The link is read once into a local, so the null test and the field read use the same
+      ' object.
+      Dim lvSafeLink = Me.TransferedFrom_TuitionApplicantLK
+      ' With no source record, a Guid? returns null here, unlike the Decimal fields, which fall
+      ' back to 0.
+      If lvSafeLink Is Nothing Then Return Nothing
+      Return lvSafeLink.Remission
+    End Get
+  End Property
+
+  Public ReadOnly Property TransferedFrom_Remission_Label As String
+    Get
+      Dim lvLabel As String = ""
+      ' A label supplied by user code wins. Otherwise the language string keyed by the column name
+      ' is used, with the English text as its fallback.
+      If Not UserGetLabelDsc("TransferedFrom_Remission", lvLabel) Then
+        lvLabel = XperiosLanguage.GetLanguageString("Remission", "Remission")
+      End If
+      Return lvLabel
+    End Get
+  End Property
+
+  Public ReadOnly Property TransferedFrom_Remission_Visible As Boolean
+    Get
+      Select Case UserCodeCheckVisibility("TransferedFrom_Remission")
+        Case TortenixCoreEnums.CheckVisibilityEnum.Hide
+          Return False
+        Case TortenixCoreEnums.CheckVisibilityEnum.Show
+          Return True
+        Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+          ' Only ViewMode 0 hides a null Remission. Other view modes show the field even when it
+          ' has no value.
+          If Me.ViewMode = 0 Then
+            ' In design mode the sample is Guid.Empty, which still HasValue, so the field shows in
+            ' the designer. Only a missing link or a null Remission hides it.
+            If Not Me.TransferedFrom_Remission.HasValue Then Return False
+          End If
+          Return True
+        Case Else
+          Return False
+      End Select
+    End Get
+  End Property
+
+  <VSEditor("tblTuitionApplicant", "RemissionAmt")>
+  Public ReadOnly Property TransferedFrom_RemissionAmt As Decimal
+    Get
+      ' The design-mode sample is 1 rather than 0, so the amount counts as non-zero and stays
+      ' visible in the designer.
+      If Bootstrapper.IsDesignMode Then Return 1
+      Dim lvSafeLink = Me.TransferedFrom_TuitionApplicantLK
+      ' Decimal cannot hold Nothing, so VB returns 0 here. A missing source record and a stored
+      ' zero look the same to the visibility rule and the currency text, which shows the zero
+      ' amount.
+      If lvSafeLink Is Nothing Then Return Nothing
+      Return lvSafeLink.RemissionAmt
+    End Get
+  End Property
+
+  Public ReadOnly Property TransferedFrom_RemissionAmt_Formatted As String
+    Get
+      Dim lvFormatted As String = ""
+      ' A value formatted by user code is returned as it stands. The default format is used only
+      ' when UserGetFormattedValue returns False.
+      If Not UserGetFormattedValue("TransferedFrom_RemissionAmt", lvFormatted) Then
+        ' The "c" format uses the current culture's currency symbol, grouping and decimal places.
+        ' For example, 1234.5 shows as "$1,234.50" under en-US and "£1,234.50" under en-GB.
+        lvFormatted = String.Format("{0:c}", Me.TransferedFrom_RemissionAmt)
+      End If
+      Return lvFormatted
+    End Get
+  End Property
+
+  Public ReadOnly Property TransferedFrom_RemissionAmt_Label As String
+    Get
+      Dim lvLabel As String = ""
+      ' The label key passed to user code carries the TransferedFrom_ prefix, while the language
+      ' lookup uses the bare column name.
+      If Not UserGetLabelDsc("TransferedFrom_RemissionAmt", lvLabel) Then
+        lvLabel = XperiosLanguage.GetLanguageString("RemissionAmt", "Remission Amt")
+      End If
+      Return lvLabel
+    End Get
+  End Property
+
+  Public ReadOnly Property TransferedFrom_RemissionAmt_Visible As Boolean
+    Get
+      Select Case UserCodeCheckVisibility("TransferedFrom_RemissionAmt")
+        Case TortenixCoreEnums.CheckVisibilityEnum.Hide
+          Return False
+        Case TortenixCoreEnums.CheckVisibilityEnum.Show
+          Return True
+        Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+          ' Only ViewMode 0 hides a zero amount. In every other view mode the field shows even at
+          ' 0.
+          If Me.ViewMode = 0 Then
+            If Me.TransferedFrom_RemissionAmt = 0 Then Return False
+          End If
+          Return True
+        Case Else
+          Return False
+      End Select
+    End Get
+  End Property
+
+  <VSEditor("tblTuitionApplicant", "Subsidy")>
+  Public ReadOnly Property TransferedFrom_Subsidy As Guid?
+    Get
+      If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
+      Dim lvSafeLink = Me.TransferedFrom_TuitionApplicantLK
+      If lvSafeLink Is Nothing Then Return Nothing
+      Return lvSafeLink.Subsidy
+    End Get
+  End Property
+
+  Public ReadOnly Property TransferedFrom_Subsidy_Label As String
+    Get
+      Dim lvLabel As String = ""
+      If Not UserGetLabelDsc("TransferedFrom_Subsidy", lvLabel) Then
+        lvLabel = XperiosLanguage.GetLanguageString("Subsidy", "Subsidy")
+      End If
+      Return lvLabel
+    End Get
+  End Property
+
+  Public ReadOnly Property TransferedFrom_Subsidy_Visible As Boolean
+    Get
+      Select Case UserCodeCheckVisibility("TransferedFrom_Subsidy")
+        Case TortenixCoreEnums.CheckVisibilityEnum.Hide
+          Return False
+        Case TortenixCoreEnums.CheckVisibilityEnum.Show
+          Return True
+        Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+          If Me.ViewMode = 0 Then
+            If Not Me.TransferedFrom_Subsidy.HasValue Then Return False
+          End If
+          Return True
+        Case Else
+          Return False
+      End Select
+    End Get
+  End Property
+
+  <VSEditor("tblTuitionApplicant", "SubsidyAmt")>
+  Public ReadOnly Property TransferedFrom_SubsidyAmt As Decimal
+    Get
+      If Bootstrapper.IsDesignMode Then Return 1
+      Dim lvSafeLink = Me.TransferedFrom_TuitionApplicantLK
+      ' With no source record this gives 0, not null, so the Notspecified rule hides it in
+      ' ViewMode 0 just as it hides a real zero.
+      If lvSafeLink Is Nothing Then Return Nothing
+      Return lvSafeLink.SubsidyAmt
+    End Get
+  End Property
+
+  Public ReadOnly Property TransferedFrom_SubsidyAmt_Formatted As String
+    Get
+      Dim lvFormatted As String = ""
+      If Not UserGetFormattedValue("TransferedFrom_SubsidyAmt", lvFormatted) Then
+        ' With no source record the amount is 0, so this shows a zero currency value such as
+        ' "$0.00" under en-US, not an empty string.
+        lvFormatted = String.Format("{0:c}", Me.TransferedFrom_SubsidyAmt)
+      End If
+      Return lvFormatted
+    End Get
+  End Property
+
+  Public ReadOnly Property TransferedFrom_SubsidyAmt_Label As String
+    Get
+      Dim lvLabel As String = ""
+      If Not UserGetLabelDsc("TransferedFrom_SubsidyAmt", lvLabel) Then
+        lvLabel = XperiosLanguage.GetLanguageString("SubsidyAmt", "Subsidy Amt")
+      End If
+      Return lvLabel
+    End Get
+  End Property
+
+  Public ReadOnly Property TransferedFrom_SubsidyAmt_Visible As Boolean
+    Get
+      Select Case UserCodeCheckVisibility("TransferedFrom_SubsidyAmt")
+        Case TortenixCoreEnums.CheckVisibilityEnum.Hide
+          Return False
+        Case TortenixCoreEnums.CheckVisibilityEnum.Show
+          Return True
+        Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+          If Me.ViewMode = 0 Then
+            If Me.TransferedFrom_SubsidyAmt = 0 Then Return False
+          End If
+          Return True
+        Case Else
+          Return False
+      End Select
+    End Get
+  End Property
+
+  <VSEditor("tblTuitionApplicant", "DiscountDsc", MaxLength:=255)>
+  Public ReadOnly Property TransferedFrom_DiscountDsc As String
+    Get
+      ' The sample text is non-empty, so the ViewMode 0 rule keeps the field visible in the
+      ' designer.
+      If Bootstrapper.IsDesignMode Then Return "(DiscountDsc Value)"
+      Dim lvSafeLink = Me.TransferedFrom_TuitionApplicantLK
+      ' With no source record a string field returns Nothing. The visibility test treats this as
+      ' "".
+      If lvSafeLink Is Nothing Then Return Nothing
+      Return lvSafeLink.DiscountDsc
+    End Get
+  End Property
+
+  Public ReadOnly Property TransferedFrom_DiscountDsc_Label As String
+    Get
+      Dim lvLabel As String = ""
+      If Not UserGetLabelDsc("TransferedFrom_DiscountDsc", lvLabel) Then
+        lvLabel = XperiosLanguage.GetLanguageString("DiscountDsc", "Discount")
+      End If
+      Return lvLabel
+    End Get
+  End Property
+
+  Public ReadOnly Property TransferedFrom_DiscountDsc_Visible As Boolean
+    Get
+      Select Case UserCodeCheckVisibility("TransferedFrom_DiscountDsc")
+        Case TortenixCoreEnums.CheckVisibilityEnum.Hide
+          Return False
+        Case TortenixCoreEnums.CheckVisibilityEnum.Show
+          Return True
+        Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+          If Me.ViewMode = 0 Then
+            ' In VB a Nothing string compares equal to "", so this also hides the field when there
+            ' is no source record, not only when the text is blank.
+            If Me.TransferedFrom_DiscountDsc = "" Then Return False
+          End If
+          Return True
+        Case Else
+          Return False
+      End Select
+    End Get
+  End Property
+
+  <VSEditor("tblTuitionApplicant", "Discount")>
+  Public ReadOnly Property TransferedFrom_Discount As Decimal
+    Get
+      If Bootstrapper.IsDesignMode Then Return 1
+      Dim lvSafeLink = Me.TransferedFrom_TuitionApplicantLK
+      ' With no source record this gives 0. The formatted text then shows a zero currency amount
+      ' rather than an empty string.
+      If lvSafeLink Is Nothing Then Return Nothing
+      Return lvSafeLink.Discount
+    End Get
+  End Property
+
+  Public ReadOnly Property TransferedFrom_Discount_Formatted As String
+    Get
+      Dim lvFormatted As String = ""
+      If Not UserGetFormattedValue("TransferedFrom_Discount", lvFormatted) Then
+        lvFormatted = String.Format("{0:c}", Me.TransferedFrom_Discount)
+      End If
+      Return lvFormatted
+    End Get
+  End Property
+
+  Public ReadOnly Property TransferedFrom_Discount_Label As String
+    Get
+      Dim lvLabel As String = ""
+      If Not UserGetLabelDsc("TransferedFrom_Discount", lvLabel) Then
+        lvLabel = XperiosLanguage.GetLanguageString("Discount", "Discount")
+      End If
+      Return lvLabel
+    End Get
+  End Property
+
+  Public ReadOnly Property TransferedFrom_Discount_Visible As Boolean
+    Get
+      Select Case UserCodeCheckVisibility("TransferedFrom_Discount")
+        Case TortenixCoreEnums.CheckVisibilityEnum.Hide
+          Return False
+        Case TortenixCoreEnums.CheckVisibilityEnum.Show
+          Return True
+        Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+          If Me.ViewMode = 0 Then
+            If Me.TransferedFrom_Discount = 0 Then Return False
+          End If
+          Return True
+        Case Else
+          Return False
+      End Select
+    End Get
+  End Property
+
+  <VSEditor("tblTuitionApplicant", "SiblingDiscountType", MaxLength:=1)>
+  Public ReadOnly Property TransferedFrom_SiblingDiscountType As String
+    Get
+      If Bootstrapper.IsDesignMode Then Return "(SiblingDiscountType Value)"
+      Dim lvSafeLink = Me.TransferedFrom_TuitionApplicantLK
+      If lvSafeLink Is Nothing Then Return Nothing
+      Return lvSafeLink.SiblingDiscountType
+    End Get
+  End Property
+
+  Public ReadOnly Property TransferedFrom_SiblingDiscountType_Label As String
+    Get
+      Dim lvLabel As String = ""
+      If Not UserGetLabelDsc("TransferedFrom_SiblingDiscountType", lvLabel) Then
+        lvLabel = XperiosLanguage.GetLanguageString("SiblingDiscountType", "Sibling Discount Type")
+      End If
+      Return lvLabel
+    End Get
+  End Property
+
+  Public ReadOnly Property TransferedFrom_SiblingDiscountType_Visible As Boolean
+    Get
+      Select Case UserCodeCheckVisibility("TransferedFrom_SiblingDiscountType")
+        Case TortenixCoreEnums.CheckVisibilityEnum.Hide
+          Return False
+        Case TortenixCoreEnums.CheckVisibilityEnum.Show
+          Return True
+        Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+          If Me.ViewMode = 0 Then
+            ' This is true for both Nothing and "", so a missing source record hides the field in
+            ' ViewMode 0.
+            If Me.TransferedFrom_SiblingDiscountType = "" Then Return False
+          End If
+          Return True
+        Case Else
+          Return False
+      End Select
+    End Get
+  End Property
+
+  <VSEditor("tblTuitionApplicant", "SiblingDiscountValue")>
+  Public ReadOnly Property TransferedFrom_SiblingDiscountValue As Single
+    Get
+      If Bootstrapper.IsDesignMode Then Return 1
+      Dim lvSafeLink = Me.TransferedFrom_TuitionApplicantLK
+      ' Single cannot hold Nothing either, so a missing source record reads as 0.
+      If lvSafeLink Is Nothing Then Return Nothing
+      Return lvSafeLink.SiblingDiscountValue
+    End Get
+  End Property
+
+  Public ReadOnly Property TransferedFrom_SiblingDiscountValue_Formatted As String
+    Get
+      Dim lvFormatted As String = ""
+      If Not UserGetFormattedValue("TransferedFrom_SiblingDiscountValue", lvFormatted) Then
+        ' The Single is shown as a plain number with no currency symbol or fixed decimals. For
+        ' example, 12.5 shows as "12.5" and 10 shows as "10".
+        lvFormatted = String.Format("{0}", Me.TransferedFrom_SiblingDiscountValue)
+      End If
+      Return lvFormatted
+    End Get
+  End Property
+
+  Public ReadOnly Property TransferedFrom_SiblingDiscountValue_Label As String
+    Get
+      Dim lvLabel As String = ""
+      If Not UserGetLabelDsc("TransferedFrom_SiblingDiscountValue", lvLabel) Then
+        lvLabel = XperiosLanguage.GetLanguageString("SiblingDiscountValue", "Sibling Discount Value")
+      End If
+      Return lvLabel
+    End Get
+  End Property
+
+  Public ReadOnly Property TransferedFrom_SiblingDiscountValue_Visible As Boolean
+    Get
+      Select Case UserCodeCheckVisibility("TransferedFrom_SiblingDiscountValue")
+        Case TortenixCoreEnums.CheckVisibilityEnum.Hide
+          Return False
+        Case TortenixCoreEnums.CheckVisibilityEnum.Show
+          Return True
+        Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+          If Me.ViewMode = 0 Then
+            ' This is an exact comparison with 0 on a Single, so any non-zero value, however
+            ' small, keeps the field visible.
+            If Me.TransferedFrom_SiblingDiscountValue = 0 Then Return False
+          End If
+          Return True
+        Case Else
+          Return False
+      End Select
+    End Get
+  End Property
+
+  <VSEditor("tblTuitionApplicant", "SiblingDiscount")>
+  Public ReadOnly Property TransferedFrom_SiblingDiscount As Decimal
+    Get
+      If Bootstrapper.IsDesignMode Then Return 1
+      Dim lvSafeLink = Me.TransferedFrom_TuitionApplicantLK
+      If lvSafeLink Is Nothing Then Return Nothing
+      Return lvSafeLink.SiblingDiscount
+    End Get
+  End Property
+
+  Public ReadOnly Property TransferedFrom_SiblingDiscount_Formatted As String
+    Get
+      Dim lvFormatted As String = ""
+      If Not UserGetFormattedValue("TransferedFrom_SiblingDiscount", lvFormatted) Then
+        lvFormatted = String.Format("{0:c}", Me.TransferedFrom_SiblingDiscount)
+      End If
+      Return lvFormatted
+    End Get
+  End Property
+
+  Public ReadOnly Property TransferedFrom_SiblingDiscount_Label As String
+    Get
+      Dim lvLabel As String = ""
+      If Not UserGetLabelDsc("TransferedFrom_SiblingDiscount", lvLabel) Then
+        lvLabel = XperiosLanguage.GetLanguageString("SiblingDiscount", "Sibling Discount")
+      End If
+      Return lvLabel
+    End Get
+  End Property
+
+  Public ReadOnly Property TransferedFrom_SiblingDiscount_Visible As Boolean
+    Get
+      Select Case UserCodeCheckVisibility("TransferedFrom_SiblingDiscount")
+        Case TortenixCoreEnums.CheckVisibilityEnum.Hide
+          Return False
+        Case TortenixCoreEnums.CheckVisibilityEnum.Show
+          Return True
+        Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+          If Me.ViewMode = 0 Then
+            If Me.TransferedFrom_SiblingDiscount = 0 Then Return False
+          End If
+          Return True
+        Case Else
+          Return False
+      End Select
+    End Get
+  End Property
+
+  <VSEditor("tblTuitionApplicant", "MultiDiscountType", MaxLength:=1)>
+  Public ReadOnly Property TransferedFrom_MultiDiscountType As String
+    Get
+      If Bootstrapper.IsDesignMode Then Return "(MultiDiscountType Value)"
+      Dim lvSafeLink = Me.TransferedFrom_TuitionApplicantLK
+      If lvSafeLink Is Nothing Then Return Nothing
+      Return lvSafeLink.MultiDiscountType
+    End Get
+  End Property
+
+  Public ReadOnly Property TransferedFrom_MultiDiscountType_Formatted As String
+    Get
+      Dim lvFormatted As String = ""
+      If Not UserGetFormattedValue("TransferedFrom_MultiDiscountType", lvFormatted) Then
+        ' A Nothing type gives "" without touching the value.
+        If Me.TransferedFrom_MultiDiscountType Is Nothing Then
+          lvFormatted = ""
+        Else
+          Dim lvType As String = Me.TransferedFrom_MultiDiscountType
+          lvFormatted = ""
+        End If
+      End If
+      Return lvFormatted
+    End Get
+  End Property
+
+  Public ReadOnly Property TransferedFrom_MultiDiscountType_Label As String
+    Get
+      Dim lvLabel As String = ""
+      If Not UserGetLabelDsc("TransferedFrom_MultiDiscountType", lvLabel) Then
+        lvLabel = XperiosLanguage.GetLanguageString("MultiDiscountType", "Multi Discount Type")
+      End If
+      Return lvLabel
+    End Get
+  End Property
+
+  Public ReadOnly Property TransferedFrom_MultiDiscountType_Visible As Boolean
+    Get
+      Select Case UserCodeCheckVisibility("TransferedFrom_MultiDiscountType")
+        Case TortenixCoreEnums.CheckVisibilityEnum.Hide
+          Return False
+        Case TortenixCoreEnums.CheckVisibilityEnum.Show
+          Return True
+        Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+          If Me.ViewMode = 0 Then
+            If Me.TransferedFrom_MultiDiscountType = "" Then Return False
+          End If
+          Return True
+        Case Else
+          Return False
+      End Select
+    End Get
+  End Property
+
+  <VSEditor("tblTuitionApplicant", "MultiDiscountValue")>
+  Public ReadOnly Property TransferedFrom_MultiDiscountValue As Single
+    Get
+      If Bootstrapper.IsDesignMode Then Return 1
+      Dim lvSafeLink = Me.TransferedFrom_TuitionApplicantLK
+      If lvSafeLink Is Nothing Then Return Nothing
+      Return lvSafeLink.MultiDiscountValue
+    End Get
+  End Property
+
+  Public ReadOnly Property TransferedFrom_MultiDiscountValue_Formatted As String
+    Get
+      Dim lvFormatted As String = ""
+      If Not UserGetFormattedValue("TransferedFrom_MultiDiscountValue", lvFormatted) Then
+        ' The Single is shown as a plain number. For example, 7.25 shows as "7.25", and a missing
+        ' source record shows as "0".
+        lvFormatted = String.Format("{0}", Me.TransferedFrom_MultiDiscountValue)
+      End If
+      Return lvFormatted
+    End Get
+  End Property
+
+  Public ReadOnly Property TransferedFrom_MultiDiscountValue_Label As String
+    Get
+      Dim lvLabel As String = ""
+      If Not UserGetLabelDsc("TransferedFrom_MultiDiscountValue", lvLabel) Then
+        lvLabel = XperiosLanguage.GetLanguageString("MultiDiscountValue", "Multi Discount Value")
+      End If
+      Return lvLabel
+    End Get
+  End Property
+
+  Public ReadOnly Property TransferedFrom_MultiDiscountValue_Visible As Boolean
+    Get
+      Select Case UserCodeCheckVisibility("TransferedFrom_MultiDiscountValue")
+        Case TortenixCoreEnums.CheckVisibilityEnum.Hide
+          Return False
+        Case TortenixCoreEnums.CheckVisibilityEnum.Show
+          Return True
+        Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+          If Me.ViewMode = 0 Then
+            ' This is an exact comparison with 0 on a Single, so any non-zero value keeps the
+            ' field visible.
+            If Me.TransferedFrom_MultiDiscountValue = 0 Then Return False
+          End If
+          Return True
+        Case Else
+          Return False
+      End Select
+    End Get
+  End Property
+
+  <VSEditor("tblTuitionApplicant", "MultiDiscount")>
+  Public ReadOnly Property TransferedFrom_MultiDiscount As Decimal
+    Get
+      If Bootstrapper.IsDesignMode Then Return 1
+      Dim lvSafeLink = Me.TransferedFrom_TuitionApplicantLK
+      If lvSafeLink Is Nothing Then Return Nothing
+      Return lvSafeLink.MultiDiscount
+    End Get
+  End Property
+
+  Public ReadOnly Property TransferedFrom_MultiDiscount_Formatted As String
+    Get
+      Dim lvFormatted As String = ""
+      If Not UserGetFormattedValue("TransferedFrom_MultiDiscount", lvFormatted) Then
+        lvFormatted = String.Format("{0:c}", Me.TransferedFrom_MultiDiscount)
+      End If
+      Return lvFormatted
+    End Get
+  End Property
+
+  Public ReadOnly Property TransferedFrom_MultiDiscount_Label As String
+    Get
+      Dim lvLabel As String = ""
+      If Not UserGetLabelDsc("TransferedFrom_MultiDiscount", lvLabel) Then
+        lvLabel = XperiosLanguage.GetLanguageString("MultiDiscount", "Multi Discount")
+      End If
+      Return lvLabel
+    End Get
+  End Property
+
+  Public ReadOnly Property TransferedFrom_MultiDiscount_Visible As Boolean
+    Get
+      Select Case UserCodeCheckVisibility("TransferedFrom_MultiDiscount")
+        Case TortenixCoreEnums.CheckVisibilityEnum.Hide
+          Return False
+        Case TortenixCoreEnums.CheckVisibilityEnum.Show
+          Return True
+        Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+          If Me.ViewMode = 0 Then
+            If Me.TransferedFrom_MultiDiscount = 0 Then Return False
+          End If
+          Return True
+        Case Else
+          Return False
+      End Select
+    End Get
+  End Property
+
+  <VSEditor("tblTuitionApplicant", "GoodsValue")>
+  Public ReadOnly Property TransferedFrom_GoodsValue As Decimal
+    Get
+      If Bootstrapper.IsDesignMode Then Return 1
+      Dim lvSafeLink = Me.TransferedFrom_TuitionApplicantLK
+      If lvSafeLink Is Nothing Then Return Nothing
+      Return lvSafeLink.GoodsValue
+    End Get
+  End Property
+
+  Public ReadOnly Property TransferedFrom_GoodsValue_Formatted As String
+    Get
+      Dim lvFormatted As String = ""
+      ' The amount is formatted from the property, so design mode shows the sample 1 as a currency
+      ' value.
+      If Not UserGetFormattedValue("TransferedFrom_GoodsValue", lvFormatted) Then
+        lvFormatted = String.Format("{0:c}", Me.TransferedFrom_GoodsValue)
+      End If
+      Return lvFormatted
+    End Get
+  End Property
+
+  Public ReadOnly Property TransferedFrom_GoodsValue_Label As String
+    Get
+      Dim lvLabel As String = ""
+      If Not UserGetLabelDsc("TransferedFrom_GoodsValue", lvLabel) Then
+        lvLabel = XperiosLanguage.GetLanguageString("GoodsValue", "Goods Value")
+      End If
+      Return lvLabel
+    End Get
+  End Property
+
+  Public ReadOnly Property TransferedFrom_GoodsValue_Visible As Boolean
+    Get
+      Select Case UserCodeCheckVisibility("TransferedFrom_GoodsValue")
+        Case TortenixCoreEnums.CheckVisibilityEnum.Hide
+          Return False
+        Case TortenixCoreEnums.CheckVisibilityEnum.Show
+          Return True
+        Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+          If Me.ViewMode = 0 Then
+            If Me.TransferedFrom_GoodsValue = 0 Then Return False
+          End If
+          Return True
+        Case Else
+          Return False
+      End Select
+    End Get
+  End Property
+
+  <VSEditor("tblTuitionApplicant", "VATValue")>
+  Public ReadOnly Property TransferedFrom_VATValue As Decimal
+    Get
+      If Bootstrapper.IsDesignMode Then Return 1
+      Dim lvSafeLink = Me.TransferedFrom_TuitionApplicantLK
+      If lvSafeLink Is Nothing Then Return Nothing
+      Return lvSafeLink.VATValue
+    End Get
+  End Property
+
+  Public ReadOnly Property TransferedFrom_VATValue_Formatted As String
+    Get
+      Dim lvFormatted As String = ""
+      If Not UserGetFormattedValue("TransferedFrom_VATValue", lvFormatted) Then
+        ' With no source record this formats 0, so the field shows a zero currency amount.
+        lvFormatted = String.Format("{0:c}", Me.TransferedFrom_VATValue)
+      End If
+      Return lvFormatted
+    End Get
+  End Property
+
+  Public ReadOnly Property TransferedFrom_VATValue_Label As String
+    Get
+      Dim lvLabel As String = ""
+      If Not UserGetLabelDsc("TransferedFrom_VATValue", lvLabel) Then
+        ' The fallback text is "VATValue" with no space, unlike the other labels. Whatever is
+        ' passed here appears when no translation exists.
+        lvLabel = XperiosLanguage.GetLanguageString("VATValue", "VATValue")
+      End If
+      Return lvLabel
+    End Get
+  End Property
+
+  Public ReadOnly Property TransferedFrom_VATValue_Visible As Boolean
+    Get
+      Select Case UserCodeCheckVisibility("TransferedFrom_VATValue")
+        Case TortenixCoreEnums.CheckVisibilityEnum.Hide
+          Return False
+        Case TortenixCoreEnums.CheckVisibilityEnum.Show
+          Return True
+        Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+          If Me.ViewMode = 0 Then
+            If Me.TransferedFrom_VATValue = 0 Then Return False
+          End If
+          Return True
+        Case Else
+          Return False
+      End Select
+    End Get
+  End Property
+
+  <VSEditor("tblTuitionApplicant", "LedgerCode")>
+  Public ReadOnly Property TransferedFrom_LedgerCode As Guid?
+    Get
+      If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
+      Dim lvSafeLink = Me.TransferedFrom_TuitionApplicantLK
+      If lvSafeLink Is Nothing Then Return Nothing
+      Return lvSafeLink.LedgerCode
+    End Get
+  End Property
+
+  Public ReadOnly Property TransferedFrom_LedgerCode_Label As String
+    Get
+      Dim lvLabel As String = ""
+      If Not UserGetLabelDsc("TransferedFrom_LedgerCode", lvLabel) Then
+        lvLabel = XperiosLanguage.GetLanguageString("LedgerCode", "Ledger Code")
+      End If
+      Return lvLabel
+    End Get
+  End Property
+
+  Public ReadOnly Property TransferedFrom_LedgerCode_Visible As Boolean
+    Get
+      Select Case UserCodeCheckVisibility("TransferedFrom_LedgerCode")
+        Case TortenixCoreEnums.CheckVisibilityEnum.Hide
+          Return False
+        Case TortenixCoreEnums.CheckVisibilityEnum.Show
+          Return True
+        Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+          If Me.ViewMode = 0 Then
+            ' HasValue is false both for a missing source record and for a null LedgerCode. The
+            ' designer's Guid.Empty sample counts as a value and is shown.
+            If Not Me.TransferedFrom_LedgerCode.HasValue Then Return False
+          End If
+          Return True
+        Case Else
+          Return False
+      End Select
+    End Get
+  End Property
+
+  <VSEditor("tblTuitionApplicant", "Narrative", MaxLength:=255)>
+  Public ReadOnly Property TransferedFrom_Narrative As String
+    Get
+      If Bootstrapper.IsDesignMode Then Return "(Narrative Value)"
+      Dim lvSafeLink = Me.TransferedFrom_TuitionApplicantLK
+      If lvSafeLink Is Nothing Then Return Nothing
+      Return lvSafeLink.Narrative
+    End Get
+  End Property
+
+  Public ReadOnly Property TransferedFrom_Narrative_Label As String
+    Get
+      Dim lvLabel As String = ""
+      If Not UserGetLabelDsc("TransferedFrom_Narrative", lvLabel) Then
+        lvLabel = XperiosLanguage.GetLanguageString("Narrative", "Narrative")
+      End If
+      Return lvLabel
+    End Get
+  End Property
+
+  Public ReadOnly Property TransferedFrom_Narrative_Visible As Boolean
+    Get
+      Select Case UserCodeCheckVisibility("TransferedFrom_Narrative")
+        Case TortenixCoreEnums.CheckVisibilityEnum.Hide
+          Return False
+        Case TortenixCoreEnums.CheckVisibilityEnum.Show
+          Return True
+        Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+          If Me.ViewMode = 0 Then
+            ' This is true for both Nothing and "", so a missing source record hides the field in
+            ' ViewMode 0.
+            If Me.TransferedFrom_Narrative = "" Then Return False
+          End If
+          Return True
+        Case Else
+          Return False
+      End Select
+    End Get
+  End Property
+
+  <VSEditor("tblTuitionApplicant", "FinishDate")>
+  Public ReadOnly Property TransferedFrom_FinishDate As Date?
+    Get
+      ' CDate parses this sample string using the current culture. It is used only in design mode.
+      If Bootstrapper.IsDesignMode Then Return CDate("01-Jan-2000")
+      Dim lvSafeLink = Me.TransferedFrom_TuitionApplicantLK
+      ' With no source record this returns a null Date?, which the formatted text turns into "".
+      If lvSafeLink Is Nothing Then Return Nothing
+      Return lvSafeLink.FinishDate
+    End Get
+  End Property
+
+  Public ReadOnly Property TransferedFrom_FinishDate_Formatted As String
+    Get
+      Dim lvFormatted As String = ""
+      If Not UserGetFormattedValue("TransferedFrom_FinishDate", lvFormatted) Then
+        ' A null date, including a missing source record, leaves the text as "" rather than
+        ' formatting Nothing.
+        If Me.TransferedFrom_FinishDate.HasValue Then
+          ' This uses the UI culture, while the currency fields call String.Format with no
+          ' provider and so follow the current culture. The two can differ. The pattern gives a
+          ' two-digit day, the culture's abbreviated month name and a two-digit year.
+          lvFormatted = String.Format(Thread.CurrentThread.CurrentUICulture, "{0:dd-MMM-yy}", Me.TransferedFrom_FinishDate)
+        End If
+      End If
+      Return lvFormatted
+    End Get
+  End Property
+
+  Public ReadOnly Property TransferedFrom_FinishDate_Label As String
+    Get
+      Dim lvLabel As String = ""
+      If Not UserGetLabelDsc("TransferedFrom_FinishDate", lvLabel) Then
+        lvLabel = XperiosLanguage.GetLanguageString("FinishDate", "Finish Date")
+      End If
+      Return lvLabel
+    End Get
+  End Property
+
+End Class

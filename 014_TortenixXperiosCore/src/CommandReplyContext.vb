@@ -1,0 +1,40 @@
+Public Class CommandReplyContext
+    Inherits ServerReplyContext
+
+    Public Property CommandProcessed As Boolean
+
+    Public Property ErrorTitle As String
+
+    ''' <summary>
+    ''' Success reply. The error state is cleared, so CommandProcessed is the only value the
+    ''' caller chooses.
+    ''' </summary>
+    Sub New(ByVal CommandProcessed As Boolean)
+        Me.CommandProcessed = CommandProcessed
+        Me.Success = True
+        Me.ErrorContext = Nothing
+        Me.ResultInformation = ""
+        ErrorTitle = ""
+    End Sub
+
+    ''' <summary>
+    ''' Failure reply. CommandProcessed is forced to True, so a failed command still counts as
+    ''' processed.
+    ''' </summary>
+    Sub New(ErrorTitle As String, ByVal ErrorContext As ErrorContext, Optional ByVal ResultInformation As String = "")
+        Me.CommandProcessed = True
+        Me.Success = False
+        Me.ErrorContext = ErrorContext
+        Me.ResultInformation = ResultInformation
+        Me.ErrorTitle = ErrorTitle
+    End Sub
+
+    Public Overrides Sub SetError(ByVal ErrorTitle As String, ByVal ErrorMsg As String, Optional ByVal ResultInformation As String = "")
+        MyBase.SetError(ErrorTitle, ErrorMsg, ResultInformation)
+        ' Only this overload marks the command processed. The other SetError overloads leave
+        ' CommandProcessed unchanged.
+        CommandProcessed = True
+    End Sub
+
+
+End Class

@@ -1,0 +1,6 @@
+''' <summary>
+''' Marker interface for list rows that adds nothing to IBaseModel.
+''' </summary>
+Public Interface IListBaseModel
+    Inherits IBaseModel
+End Interface

@@ -1,0 +1,11 @@
+''' <summary>
+''' Stored in IOAuthentication.OAuthProvider to say which provider a sign-in uses.
+''' </summary>
+Public Enum OAuthProviderEnum
+    Zendevio
+    Microsoft365
+    Gmail
+    X
+    Facebook
+    LinkedIn
+End Enum

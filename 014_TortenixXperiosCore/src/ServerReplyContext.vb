@@ -1,0 +1,166 @@
+Imports System.Runtime.Serialization
+
+''' <summary>
+''' Base for server replies. A new instance reports success, and every SetError, SetFatalError
+''' and SetNoConnection call sets Success to False.
+''' </summary>
+<DataContract>
+Public Class ServerReplyContext
+    Implements IServerReplyContext, IDisposable
+
+    Private disposedValue As Boolean ' Beantragt, um redundante Aufrufe zu erkennen.
+
+    Public Sub New()
+        Success = True
+        ErrorContext = Nothing
+        ResultInformation = ""
+        ' Only SetNoConnection clears this flag.
+        InternetConnection = True
+        Abort = False
+    End Sub
+
+    <DataMember>
+    Public Property Success As Boolean Implements IServerReplyContext.Success
+
+    <DataMember>
+    Public Property ErrorContext As ErrorContext Implements IServerReplyContext.ErrorContext
+
+    <DataMember>
+    Public Property ResultInformation As String Implements IServerReplyContext.ResultInformation
+
+    <DataMember>
+    Public Property InternetConnection As Boolean Implements IServerReplyContext.InternetConnection
+
+    <DataMember>
+    Public Property Abort As Boolean Implements IServerReplyContext.Abort
+
+    ''' <summary>
+    ''' Drops any subclass payload. ErrorContext is shared with the copy, not cloned.
+    ''' </summary>
+    Public Function ToServerReplyContext() As ServerReplyContext
+        Dim Reply As New ServerReplyContext
+
+        Reply.Success = Success
+        Reply.ErrorContext = ErrorContext
+        Reply.ResultInformation = ResultInformation
+        Reply.InternetConnection = InternetConnection
+        Reply.Abort = Abort
+        Return Reply
+    End Function
+
+    ''' <summary>
+    ''' InternetConnection is not copied, so the result always reports True. Success set by the
+    ''' constructor is then overwritten from this reply.
+    ''' </summary>
+    Public Function ToCommandReplyContext(CommandProcessed As Boolean) As CommandReplyContext
+        Dim Reply As New CommandReplyContext(CommandProcessed)
+
+        Reply.Success = Success
+        Reply.ErrorContext = ErrorContext
+        Reply.ResultInformation = ResultInformation
+        Reply.Abort = Abort
+        Return Reply
+    End Function
+
+    Public Overridable Sub SetError(
+                                    ByVal ErrorTitle As String,
+                                    ByVal ErrorMsg As String,
+                                    Optional ByVal ResultInformation As String = "") Implements IServerReplyContext.SetError
+
+        Me.Success = False
+        ' The ErrorContext must exist before Title and IsFatal can be set on it.
+        Me.ErrorContext = New ErrorContext(ErrorMsg)
+        Me.ResultInformation = ResultInformation
+        Me.ErrorContext.Title = ErrorTitle
+        Me.ErrorContext.IsFatal = False
+    End Sub
+
+    Public Overridable Sub SetError(
+                                    ByVal ErrorTitle As String,
+                                    ByVal ServerReplyContext As ServerReplyContext,
+                                    Optional ByVal ResultInformation As String = "") Implements IServerReplyContext.SetError
+        Me.Success = False
+        ' Shares the source's ErrorContext, so later edits show in both. It is Nothing if the
+        ' source held no error.
+        Me.ErrorContext = ServerReplyContext.ErrorContext
+
+        Me.ResultInformation = ResultInformation
+    End Sub
+
+    Public Sub SetError(ByVal ErrorTitle As String, ByVal Ex As System.Exception, ByVal MethodName As String, Optional ByVal AdditionalInformation As String = "") Implements IServerReplyContext.SetError
+        Me.Success = False
+        Me.ErrorContext = New ErrorContext(Ex, MethodName, AdditionalInformation)
+        Me.ErrorContext.Title = ErrorTitle
+        Me.ErrorContext.IsFatal = False
+    End Sub
+
+    Public Sub SetError(ByVal ErrorContext As IErrorContext, Optional ByVal ResultInformation As String = "") Implements IServerReplyContext.SetError
+        Me.Success = False
+        ' CType throws InvalidCastException for any other IErrorContext implementation.
+        Me.ErrorContext = CType(ErrorContext, ErrorContext)
+        Me.ResultInformation = ResultInformation
+    End Sub
+
+    Public Overridable Sub SetError(
+                                    ByVal ErrorTitle As String,
+                                    ByVal ErrorCode As Integer,
+                                    Optional ByVal ResultInformation As String = "") Implements IServerReplyContext.SetError
+
+        Me.Success = False
+        ' Message and MethodName are empty; only Title and ErrorCode identify this error.
+        Me.ErrorContext = New ErrorContext("", "")
+        Me.ResultInformation = ResultInformation
+        Me.ErrorContext.Title = ErrorTitle
+        Me.ErrorContext.IsFatal = False
+        Me.ErrorContext.ErrorCode = ErrorCode
+    End Sub
+
+    Public Sub SetFatalError(ByVal ErrorTitle As String, ByVal Ex As System.Exception, ByVal MethodName As String, Optional ByVal AdditionalInformation As String = "") Implements IServerReplyContext.SetFatalError
+        Me.Success = False
+        Me.ErrorContext = New ErrorContext(Ex, MethodName, AdditionalInformation)
+        Me.ErrorContext.Title = ErrorTitle
+        Me.ErrorContext.IsFatal = True
+    End Sub
+
+    Public Sub SetFatalError(
+                             ByVal ErrorTitle As String,
+                             ByVal ErrorMsg As String,
+                             Optional ByVal ResultInformation As String = "") Implements IServerReplyContext.SetFatalError
+        Me.Success = False
+        Me.ErrorContext = New ErrorContext(ErrorMsg)
+        Me.ResultInformation = ResultInformation
+        Me.ErrorContext.Title = ErrorTitle
+        Me.ErrorContext.IsFatal = True
+    End Sub
+
+    Public Sub SetNoConnection(ByVal Api As String, ByVal ServerReplyContext As ServerReplyContext) Implements IServerReplyContext.SetNoConnection
+        Me.Success = False
+        Me.ErrorContext = ServerReplyContext.ErrorContext
+        ' The source must carry an ErrorContext, or this line throws. Because the object is
+        ' shared, the source's Title becomes Api too.
+        Me.ErrorContext.Title = Api
+        Me.ErrorContext.IsFatal = False
+        Me.InternetConnection = False
+    End Sub
+
+
+    ' IDisposable
+    Protected Overridable Sub Dispose(disposing As Boolean)
+        ' Only drops this reply's references, and a shared ErrorContext stays intact. Repeat
+        ' calls do nothing.
+        If Not Me.disposedValue Then
+            Me.ErrorContext = Nothing
+            Me.ResultInformation = Nothing
+            Me.disposedValue = True
+        End If
+    End Sub
+
+    ' Dieser Code wird von Visual Basic hinzugefügt, um das Dispose-Muster korrekt zu implementieren.
+    Public Sub Dispose() Implements IDisposable.Dispose
+        ' Ändern Sie diesen Code nicht. Fügen Sie Bereinigungscode in Dispose(disposing As Boolean) weiter oben in dieser Datei ein.
+        Dispose(True)
+        GC.SuppressFinalize(Me)
+    End Sub
+
+
+End Class

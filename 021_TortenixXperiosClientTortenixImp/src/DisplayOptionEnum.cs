@@ -1,0 +1,14 @@
+namespace Tortenix.Xperios.Client.TortenixImpressions
+{
+    /// <summary>
+    /// Where the page is shown or produced; values may be stored.
+    /// </summary>
+    public enum DisplayOptionEnum
+    {
+        Dashboard = 0,
+        Design = 1,
+        HTMLDesktop = 2,
+        HTMLMobile = 3,
+        Export = 4
+    }
+}

@@ -1,0 +1,9 @@
+namespace Tortenix.Xperios.Client.TortenixImpressions;
+
+/// <summary>
+/// Has no members.
+/// </summary>
+public class HTMLConverter
+{
+    
+}

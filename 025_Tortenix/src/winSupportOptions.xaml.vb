@@ -1,0 +1,23 @@
+Imports System.Windows
+
+Public Class winSupportOptions
+
+    Sub New()
+
+        ' This call is required by the designer.
+        InitializeComponent()
+
+        ' Add any initialization after the InitializeComponent() call.
+        Try ' Load the Styles
+            ' WPF searches merged dictionaries last-added first, so Tortenix.xaml wins over the
+            ' dark file on duplicate keys.
+            Me.Resources.MergedDictionaries.Add(New ResourceDictionary() With {.Source = New Uri($"pack://application:,,,/Tortenix.Core.WPF;component/Themes/Tortenix{"Dark"}.xaml", UriKind.Absolute)})
+            Me.Resources.MergedDictionaries.Add(New ResourceDictionary() With {.Source = New Uri("pack://application:,,,/Tortenix.Core.WPF;component/Themes/Tortenix.xaml", UriKind.Absolute)})
+        Catch ex As Exception
+            ' Failure is reported, not rethrown; the window still opens.
+            MsgBox("Error loading Styles - " + ex.Message)
+        End Try
+
+    End Sub
+
+End Class

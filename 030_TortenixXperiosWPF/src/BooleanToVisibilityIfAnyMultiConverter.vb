@@ -1,0 +1,19 @@
+Imports System.Globalization
+Imports System.Windows
+Imports System.Windows.Data
+
+Public Class BooleanToVisibilityIfAnyMultiConverter
+    Implements IMultiValueConverter
+
+
+    Public Function Convert(values As Object(), targetType As Type, parameter As Object, culture As CultureInfo) As Object Implements IMultiValueConverter.Convert
+        ' Non-Boolean entries, such as unset binding values, are skipped. With no Booleans at all,
+        ' Any is false and the result is Collapsed.
+        Dim boolValue = values.OfType(Of Boolean)()
+        Return If(boolValue.Any(Function(b) b), Visibility.Visible, Visibility.Collapsed)
+    End Function
+
+    Public Function ConvertBack(value As Object, targetTypes() As Type, parameter As Object, culture As CultureInfo) As Object() Implements IMultiValueConverter.ConvertBack
+        Throw New NotImplementedException()
+    End Function
+End Class

@@ -1,0 +1,8 @@
+Imports System.Windows.Controls
+
+''' <summary>
+''' Declares no content or code; behaviour comes from UserControlBaseView.
+''' </summary>
+Public Class BusManPaymentScheduleManagerView
+    Inherits UserControlBaseView
+End Class

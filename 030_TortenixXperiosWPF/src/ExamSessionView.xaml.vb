@@ -1,0 +1,4 @@
+Partial Public Class ExamSessionView
+    Inherits UserControlBaseView
+
+End Class

@@ -1,0 +1,4 @@
+Partial Public Class FacultyView
+    Inherits UserControlBaseView
+
+End Class

@@ -1,0 +1,4 @@
+Partial Public Class FundingView
+    Inherits UserControlBaseView
+
+End Class

@@ -1,0 +1,4 @@
+Partial Public Class GenderView
+    Inherits UserControlBaseView
+
+End Class

@@ -1,0 +1,4 @@
+Partial Public Class GenreView
+    Inherits UserControlBaseView
+
+End Class

@@ -1,0 +1,4 @@
+Partial Public Class LKConsultationEventView
+    Inherits LKBaseView
+
+End Class

@@ -1,0 +1,4 @@
+Partial Public Class LKContactView
+    Inherits LKBaseView
+
+End Class

@@ -1,0 +1,4 @@
+Partial Public Class LKCreditReasonView
+    Inherits LKBaseView
+
+End Class

@@ -1,0 +1,4 @@
+Partial Public Class LKDashboardItemView
+    Inherits LKBaseView
+
+End Class

@@ -1,0 +1,4 @@
+Partial Public Class LKDebtorView
+    Inherits LKBaseView
+
+End Class

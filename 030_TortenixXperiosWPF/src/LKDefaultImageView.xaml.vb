@@ -1,0 +1,4 @@
+Partial Public Class LKDefaultImageView
+    Inherits LKBaseView
+
+End Class

@@ -1,0 +1,10 @@
+#Region " Imports "
+
+
+#End Region
+
+Partial Public Class LKExamSessionView
+	Inherits LKBaseView
+
+
+End Class

@@ -1,0 +1,10 @@
+#Region " Imports "
+
+
+#End Region
+
+Partial Public Class LKFacultyView
+	Inherits LKBaseView
+
+
+End Class

@@ -1,0 +1,9 @@
+#Region " Imports "
+
+
+#End Region
+Partial Public Class LKFundingView
+Inherits LKBaseView
+
+
+End Class

@@ -1,0 +1,9 @@
+Imports Tortenix.Xperios.Core
+Imports Tortenix.Xperios.ViewModels
+''' <summary>
+''' Layout is in the paired XAML, which has no ExtendedSearchArea row.
+''' </summary>
+Public Class LKPayScaleView
+    Inherits LKBaseView
+
+End Class

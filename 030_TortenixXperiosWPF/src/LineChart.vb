@@ -1,0 +1,5 @@
+''' <summary>
+''' This declaration names no base type and has no XAML.
+''' </summary>
+Public Class LineChart
+End Class

@@ -1,0 +1,5 @@
+''' <summary>
+''' UserControl whose layout, an empty Grid, is entirely in XAML.
+''' </summary>
+Class MessageContentSystemView
+End Class

@@ -1,0 +1,5 @@
+''' <summary>
+''' Its PrintBaseView base and txtReportTitle come from the XAML partial.
+''' </summary>
+Public Class QueryInsightView
+End Class

@@ -1,0 +1,13 @@
+Imports System.Windows.Controls
+
+''' <summary>
+''' Inherits must stay UserControlBaseView to match the XAML root element.
+''' </summary>
+Public Class QueryView
+    Inherits UserControlBaseView
+
+    Public Sub New()
+        ' Loads the XAML; Tab0 stays Nothing until this call completes.
+        Me.InitializeComponent()
+    End Sub
+End Class

@@ -1,0 +1,6 @@
+''' <summary>
+''' Inherits UserControlBaseView from the XAML root; the name must match x:Class.
+''' </summary>
+Public Class ReportCommentCategoryView
+
+End Class

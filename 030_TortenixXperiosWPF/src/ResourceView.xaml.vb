@@ -1,0 +1,4 @@
+Partial Public Class ResourceView
+    Inherits UserControlBaseView
+
+End Class

@@ -1,0 +1,4 @@
+Partial Public Class SchoolCategoryView
+    Inherits UserControlBaseView
+
+End Class

@@ -1,0 +1,4 @@
+Partial Public Class SchoolTypeView
+    Inherits UserControlBaseView
+
+End Class

@@ -1,0 +1,4 @@
+Partial Public Class ServiceRequestView
+    Inherits UserControlBaseView
+
+End Class

@@ -1,0 +1,5 @@
+''' <summary>
+''' Must match the XAML x:Class; all controls work through DataContext bindings.
+''' </summary>
+Public Class StudyView
+End Class

@@ -1,0 +1,6 @@
+''' <summary>
+''' All behaviour comes from PrintBaseView; this class only pairs it with the markup.
+''' </summary>
+Public Class rptDebtorRegistersView
+    Inherits PrintBaseView
+End Class

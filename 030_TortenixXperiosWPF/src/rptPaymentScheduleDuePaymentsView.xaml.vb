@@ -1,0 +1,3 @@
+Public Class rptPaymentScheduleDuePaymentsView
+    Inherits PrintBaseView
+End Class

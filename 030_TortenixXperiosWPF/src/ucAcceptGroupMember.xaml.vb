@@ -1,0 +1,3 @@
+Partial Public Class ucAcceptGroupMember
+    Inherits UserControlBaseView
+End Class

@@ -1,0 +1,10 @@
+''' <summary>
+''' Interaction logic for ucActivityRateLanguage.xaml
+''' </summary>
+
+Public Class ucActivityRateLanguage
+    Inherits UserControlBaseView
+
+
+
+End Class

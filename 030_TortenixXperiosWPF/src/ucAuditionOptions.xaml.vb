@@ -1,0 +1,7 @@
+''' <summary>
+''' Interaction logic for ucAuditionOptions.xaml, whose view holds pvAuditionDetail.
+''' </summary>
+Public Class ucAuditionOptions
+    Inherits UserControlBaseView
+
+End Class

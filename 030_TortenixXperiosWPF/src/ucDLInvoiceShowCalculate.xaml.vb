@@ -1,0 +1,7 @@
+Imports System.Windows
+Imports System.Windows.Controls
+
+Partial Public Class ucDLInvoiceShowCalculate : Inherits UserControlBaseView
+
+    
+End Class

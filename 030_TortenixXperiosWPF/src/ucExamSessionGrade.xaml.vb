@@ -1,0 +1,6 @@
+Imports System.Windows
+
+Partial Public Class ucExamSessionGrade : Inherits UserControlBaseView
+
+
+End Class

@@ -1,0 +1,6 @@
+Imports System.Windows
+
+Partial Public Class ucExamSessionGradeEdit : Inherits UserControlBaseView
+
+
+End Class

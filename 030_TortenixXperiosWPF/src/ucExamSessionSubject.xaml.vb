@@ -1,0 +1,6 @@
+Imports System.Windows
+
+Partial Public Class ucExamSessionSubject : Inherits UserControlBaseView
+
+
+End Class

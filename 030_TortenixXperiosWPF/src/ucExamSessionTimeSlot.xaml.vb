@@ -1,0 +1,6 @@
+Imports System.Windows
+
+Partial Public Class ucExamSessionTimeSlot : Inherits UserControlBaseView
+
+
+End Class

@@ -1,0 +1,3 @@
+Partial Public Class ucGenderPronoun
+    Inherits UserControlBaseView
+End Class

@@ -1,0 +1,3 @@
+Partial Public Class ucGroupActivity
+    Inherits UserControlBaseView
+End Class

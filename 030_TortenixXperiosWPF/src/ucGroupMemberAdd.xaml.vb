@@ -1,0 +1,3 @@
+Partial Public Class ucGroupMemberAdd
+    Inherits UserControlBaseView
+End Class

@@ -1,0 +1,3 @@
+Partial Public Class ucGroupMemberBillingEdit
+    Inherits UserControlBaseView
+End Class

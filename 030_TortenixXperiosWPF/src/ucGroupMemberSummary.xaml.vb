@@ -1,0 +1,3 @@
+Partial Public Class ucGroupMemberSummary
+    Inherits UserControlBaseView
+End Class

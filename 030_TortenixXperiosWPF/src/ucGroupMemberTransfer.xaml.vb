@@ -1,0 +1,3 @@
+Partial Public Class ucGroupMemberTransfer
+    Inherits UserControlBaseView
+End Class

@@ -1,0 +1,3 @@
+Partial Public Class ucGroupMembers
+    Inherits UserControlBaseView
+End Class

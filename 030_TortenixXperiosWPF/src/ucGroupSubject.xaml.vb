@@ -1,0 +1,4 @@
+Partial Public Class ucGroupSubject
+    Inherits UserControlBaseView
+
+End Class

@@ -1,0 +1,3 @@
+Partial Public Class ucGroupTransferList
+    Inherits UserControlBaseView
+End Class

@@ -1,0 +1,3 @@
+Partial Public Class ucIssueTeamMembers
+    Inherits UserControlBaseView
+End Class

@@ -1,0 +1,3 @@
+Partial Public Class ucLibraryItemResource
+    Inherits UserControlBaseView
+End Class

@@ -1,0 +1,3 @@
+Partial Public Class ucMarketingList
+    Inherits UserControlBaseView
+End Class

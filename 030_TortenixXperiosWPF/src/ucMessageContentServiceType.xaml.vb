@@ -1,0 +1,3 @@
+Partial Public Class ucMessageContentServiceType
+    Inherits UserControlBaseView
+End Class

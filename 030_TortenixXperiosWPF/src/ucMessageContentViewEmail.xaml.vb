@@ -1,0 +1,3 @@
+Partial Public Class ucMessageContentViewEmail
+    Inherits UserControlBaseView
+End Class

@@ -1,0 +1,5 @@
+Imports System.Windows.Media.Animation
+
+Partial Public Class ucSLAList
+    Inherits UserControlBaseView
+End Class

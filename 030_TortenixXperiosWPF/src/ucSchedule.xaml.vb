@@ -1,0 +1,3 @@
+Partial Public Class ucSchedule
+    Inherits UserControlBaseView
+End Class

@@ -1,0 +1,5 @@
+Imports System.Windows.Controls
+
+Partial Public Class ucTableColumnEnumValues
+    Inherits UserControlBaseView
+End Class

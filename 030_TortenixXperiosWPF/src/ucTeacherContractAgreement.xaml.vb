@@ -1,0 +1,6 @@
+''' <summary>
+''' Name and namespace must match the XAML x:Class so the generated partial merges here.
+''' </summary>
+Public Class ucTeacherContractAgreement
+    Inherits UserControlBaseView
+End Class

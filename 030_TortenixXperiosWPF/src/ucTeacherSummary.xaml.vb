@@ -1,0 +1,7 @@
+''' <summary>
+''' Base type must stay UserControlBaseView, matching the XAML root element, or partial declarations
+''' conflict.
+''' </summary>
+Public Class ucTeacherSummary
+    Inherits UserControlBaseView
+End Class

@@ -1,0 +1,3 @@
+Partial Public Class ucPayScalePoint
+    Inherits UserControlBaseView
+End Class

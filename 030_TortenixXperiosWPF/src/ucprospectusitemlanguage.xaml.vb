@@ -1,0 +1,3 @@
+Partial Public Class ucProspectusItemLanguage
+    Inherits UserControlBaseView
+End Class

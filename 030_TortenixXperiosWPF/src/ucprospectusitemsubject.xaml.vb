@@ -1,0 +1,3 @@
+Partial Public Class ucProspectusItemSubject
+    Inherits UserControlBaseView
+End Class

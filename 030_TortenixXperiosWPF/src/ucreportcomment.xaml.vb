@@ -1,0 +1,3 @@
+Partial Public Class ucReportComment
+    Inherits UserControlBaseView
+End Class

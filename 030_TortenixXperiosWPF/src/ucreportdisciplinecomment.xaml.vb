@@ -1,0 +1,3 @@
+Partial Public Class ucReportDisciplineComment
+    Inherits UserControlBaseView
+End Class

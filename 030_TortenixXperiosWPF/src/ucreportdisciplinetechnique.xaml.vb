@@ -1,0 +1,3 @@
+Partial Public Class ucReportDisciplineTechnique
+    Inherits UserControlBaseView
+End Class

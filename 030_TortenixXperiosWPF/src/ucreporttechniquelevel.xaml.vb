@@ -1,0 +1,3 @@
+Partial Public Class ucReportTechniqueLevel
+    Inherits UserControlBaseView
+End Class

@@ -1,0 +1,6 @@
+''' <summary>
+''' Combines with uctheme.xaml's generated partial class; VB allows omitting Partial here.
+''' </summary>
+Public Class ucTheme
+    Inherits UserControlBaseView
+End Class

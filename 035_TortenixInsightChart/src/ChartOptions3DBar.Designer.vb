@@ -1,0 +1,176 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class ChartOptions3DBar
+    Inherits System.Windows.Forms.UserControl
+
+    'UserControl overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.lblTitle = New Infragistics.Win.Misc.UltraLabel()
+        Me.UltraLabel2 = New Infragistics.Win.Misc.UltraLabel()
+        Me.chkShowLegend = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
+        Me.UltraGroupBox2 = New Infragistics.Win.Misc.UltraGroupBox()
+        Me.chkShowYLabels = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
+        Me.UltraGroupBox1 = New Infragistics.Win.Misc.UltraGroupBox()
+        Me.chkShowXLabels = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
+        Me.GroupBox1 = New System.Windows.Forms.GroupBox()
+        Me.trackScale = New Infragistics.Win.UltraWinEditors.UltraTrackBar()
+        Me.UltraGroupBox3 = New Infragistics.Win.Misc.UltraGroupBox()
+        Me.chkShowZLabels = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
+        CType(Me.UltraGroupBox2, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.UltraGroupBox2.SuspendLayout()
+        CType(Me.UltraGroupBox1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.UltraGroupBox1.SuspendLayout()
+        Me.GroupBox1.SuspendLayout()
+        CType(Me.UltraGroupBox3, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.UltraGroupBox3.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'lblTitle
+        '
+        Me.lblTitle.Font = New System.Drawing.Font("Microsoft Sans Serif", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblTitle.Location = New System.Drawing.Point(18, 16)
+        Me.lblTitle.Name = "lblTitle"
+        Me.lblTitle.Size = New System.Drawing.Size(239, 23)
+        Me.lblTitle.TabIndex = 29
+        Me.lblTitle.Text = "3D Bar && Bar Cylinder Chart Options"
+        '
+        'UltraLabel2
+        '
+        Me.UltraLabel2.Location = New System.Drawing.Point(13, 24)
+        Me.UltraLabel2.Name = "UltraLabel2"
+        Me.UltraLabel2.Size = New System.Drawing.Size(43, 23)
+        Me.UltraLabel2.TabIndex = 38
+        Me.UltraLabel2.Text = "Scale"
+        '
+        'chkShowLegend
+        '
+        Me.chkShowLegend.Location = New System.Drawing.Point(21, 38)
+        Me.chkShowLegend.Name = "chkShowLegend"
+        Me.chkShowLegend.Size = New System.Drawing.Size(120, 20)
+        Me.chkShowLegend.TabIndex = 36
+        Me.chkShowLegend.Text = "Show Legend"
+        '
+        'UltraGroupBox2
+        '
+        Me.UltraGroupBox2.Controls.Add(Me.chkShowYLabels)
+        Me.UltraGroupBox2.Location = New System.Drawing.Point(15, 185)
+        Me.UltraGroupBox2.Name = "UltraGroupBox2"
+        Me.UltraGroupBox2.Size = New System.Drawing.Size(294, 65)
+        Me.UltraGroupBox2.TabIndex = 35
+        Me.UltraGroupBox2.Text = "Y-Axis Options"
+        '
+        'chkShowYLabels
+        '
+        Me.chkShowYLabels.Location = New System.Drawing.Point(6, 28)
+        Me.chkShowYLabels.Name = "chkShowYLabels"
+        Me.chkShowYLabels.Size = New System.Drawing.Size(187, 20)
+        Me.chkShowYLabels.TabIndex = 20
+        Me.chkShowYLabels.Text = "Show Labels"
+        '
+        'UltraGroupBox1
+        '
+        Me.UltraGroupBox1.Controls.Add(Me.chkShowXLabels)
+        Me.UltraGroupBox1.Location = New System.Drawing.Point(15, 122)
+        Me.UltraGroupBox1.Name = "UltraGroupBox1"
+        Me.UltraGroupBox1.Size = New System.Drawing.Size(294, 61)
+        Me.UltraGroupBox1.TabIndex = 34
+        Me.UltraGroupBox1.Text = "X-Axis Options"
+        '
+        'chkShowXLabels
+        '
+        Me.chkShowXLabels.Location = New System.Drawing.Point(6, 28)
+        Me.chkShowXLabels.Name = "chkShowXLabels"
+        Me.chkShowXLabels.Size = New System.Drawing.Size(187, 20)
+        Me.chkShowXLabels.TabIndex = 20
+        Me.chkShowXLabels.Text = "Show Labels"
+        '
+        'GroupBox1
+        '
+        Me.GroupBox1.Controls.Add(Me.trackScale)
+        Me.GroupBox1.Controls.Add(Me.UltraLabel2)
+        Me.GroupBox1.Location = New System.Drawing.Point(15, 60)
+        Me.GroupBox1.Name = "GroupBox1"
+        Me.GroupBox1.Size = New System.Drawing.Size(294, 60)
+        Me.GroupBox1.TabIndex = 39
+        Me.GroupBox1.TabStop = False
+        Me.GroupBox1.Text = "3D Options"
+        '
+        'trackScale
+        '
+        Me.trackScale.Location = New System.Drawing.Point(63, 21)
+        Me.trackScale.MaxValue = 100
+        Me.trackScale.Name = "trackScale"
+        Me.trackScale.Size = New System.Drawing.Size(225, 23)
+        Me.trackScale.TabIndex = 39
+        Me.trackScale.ViewStyle = Infragistics.Win.UltraWinEditors.TrackBarViewStyle.MicrosoftOffice2003
+        '
+        'UltraGroupBox3
+        '
+        Me.UltraGroupBox3.Controls.Add(Me.chkShowZLabels)
+        Me.UltraGroupBox3.Location = New System.Drawing.Point(15, 253)
+        Me.UltraGroupBox3.Name = "UltraGroupBox3"
+        Me.UltraGroupBox3.Size = New System.Drawing.Size(294, 73)
+        Me.UltraGroupBox3.TabIndex = 42
+        Me.UltraGroupBox3.Text = "Z-Axis Options"
+        '
+        'chkShowZLabels
+        '
+        Me.chkShowZLabels.Location = New System.Drawing.Point(6, 19)
+        Me.chkShowZLabels.Name = "chkShowZLabels"
+        Me.chkShowZLabels.Size = New System.Drawing.Size(187, 20)
+        Me.chkShowZLabels.TabIndex = 20
+        Me.chkShowZLabels.Text = "Show Labels"
+        '
+        'ChartOptions3DBar
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.Controls.Add(Me.UltraGroupBox3)
+        Me.Controls.Add(Me.GroupBox1)
+        Me.Controls.Add(Me.chkShowLegend)
+        Me.Controls.Add(Me.UltraGroupBox2)
+        Me.Controls.Add(Me.UltraGroupBox1)
+        Me.Controls.Add(Me.lblTitle)
+        Me.Name = "ChartOptions3DBar"
+        Me.Size = New System.Drawing.Size(333, 329)
+        CType(Me.UltraGroupBox2, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.UltraGroupBox2.ResumeLayout(False)
+        CType(Me.UltraGroupBox1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.UltraGroupBox1.ResumeLayout(False)
+        Me.GroupBox1.ResumeLayout(False)
+        Me.GroupBox1.PerformLayout()
+        CType(Me.UltraGroupBox3, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.UltraGroupBox3.ResumeLayout(False)
+        Me.ResumeLayout(False)
+
+    End Sub
+
+    Protected Friend WithEvents lblTitle As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraLabel2 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents chkShowLegend As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents UltraGroupBox2 As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents chkShowYLabels As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents UltraGroupBox1 As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents chkShowXLabels As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents trackScale As Infragistics.Win.UltraWinEditors.UltraTrackBar
+    Friend WithEvents UltraGroupBox3 As Infragistics.Win.Misc.UltraGroupBox
+    Friend WithEvents chkShowZLabels As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+End Class

@@ -1,0 +1,57 @@
+Imports System.Runtime.Serialization
+Imports Tortenix.Xperios.Core
+
+''' <summary>
+''' Same fields as Diary_SelectPupilRecordsByContactDateModel without its school, centre, teacher,
+''' applicant and consultation members; renaming a property changes its serialized name.
+''' </summary>
+Public Class Diary_SelectPupilRecordsByDateModel
+    Inherits ListBaseModel
+
+#Region " Class Properties "
+	    ''' <summary>
+	    ''' A fresh id per new instance, so records left unassigned never share one.
+	    ''' </summary>
+	    <DataMember()> Public Property DiaryID As Guid = Guid.NewGuid()
+	
+    ''' <summary>
+    ''' Nothing by default, unlike the other strings, so callers must check for null.
+    ''' </summary>
+    <DataMember()> Public Property FirstName As String = Nothing
+    <DataMember()> Public Property LastName As String = Nothing
+	    ''' <summary>
+	    ''' Not nullable; an unset owner is Guid.Empty.
+	    ''' </summary>
+	    <DataMember()> Public Property Owner As Guid = Guid.Empty
+	    <DataMember()> Public Property Subject As String = ""
+	    <DataMember()> Public Property Location As String = ""
+	    <DataMember()> Public Property SubLocation As String = ""
+	    <DataMember()> Public Property Description As String = ""
+	    <DataMember()> Public Property ContactCategory As Integer = 0
+	    <DataMember()> Public Property ActivityPlanYear As Guid? = Nothing
+	    <DataMember()> Public Property AcademicYearTerm As Guid? = Nothing
+	    <DataMember()> Public Property AcademicYear As Guid? = Nothing
+	    <DataMember()> Public Property SessionNo As Integer = 0
+	    <DataMember()> Public Property Duration As Integer = 0
+	    <DataMember()> Public Property StartDateTime As Date? = Nothing
+	    <DataMember()> Public Property VenueRoom As Guid? = Nothing
+	    <DataMember()> Public Property TaskResult As Guid? = Nothing
+	    <DataMember()> Public Property DiaryEntryType As String = ""
+	    <DataMember()> Public Property Virtual As Boolean = False
+	    <DataMember()> Public Property AllDayEvent As Boolean = False
+	    <DataMember()> Public Property Reminder As Boolean = False
+	    <DataMember()> Public Property ReminderMinutesBeforeStart As Integer = 0
+	    <DataMember()> Public Property RegisterKey As Guid? = Nothing
+	    <DataMember()> Public Property Assessment As Guid? = Nothing
+	    <DataMember()> Public Property TeachingGroup As String = ""
+	    <DataMember()> Public Property Cost As Decimal = 0.0
+	    <DataMember()> Public Property PaymentType As String = ""
+	    <DataMember()> Public Property AdhocPayment As Decimal = 0.0
+	    <DataMember()> Public Property MadeUp As Boolean = False
+
+    <DataMember()> Public Property PupilOffset As Integer = 0
+
+    <DataMember()> Public Property ActivityRateDuration As Integer = 0
+#End Region
+
+End Class

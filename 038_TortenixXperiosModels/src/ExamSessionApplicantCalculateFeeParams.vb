@@ -1,0 +1,18 @@
+''' <summary>
+''' Unset Guid keys read as Guid.Empty; only the nullable IDs can be Nothing. Amounts default to
+''' zero.
+''' </summary>
+Public Class ExamSessionApplicantCalculateFeeParams
+    Public Property AcademicYear As Guid
+    Public Property StartDate As Date
+    Public Property Cost As Decimal
+    Public Property Remission As Guid?
+    Public Property DiscountCodeID As Guid?
+    Public Property Discount As Decimal
+    Public Property Bursary1Amt As Decimal
+    Public Property Bursary2Amt As Decimal
+    Public Property Debtor As Guid
+    Public Property PupilID As Guid?
+    Public Property VATCode As Guid
+    Public Property ExamSessionGrade As Guid?
+End Class

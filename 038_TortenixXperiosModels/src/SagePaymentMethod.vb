@@ -1,0 +1,5 @@
+Public Class SagePaymentMethod
+
+	Property card As SageCard
+
+End Class

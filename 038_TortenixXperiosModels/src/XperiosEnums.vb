@@ -1,0 +1,102 @@
+Public Class XperiosEnums
+
+	''' <summary>
+	''' No member is 0, so an unassigned UserTypeEnum variable holds a value that matches no member;
+	''' 3 is also unused.
+	''' </summary>
+	Public Enum UserTypeEnum
+		Admin = 1
+		Teacher = 2
+		Parent = 4
+		Pupil = 5
+	End Enum
+
+	Public Enum ScheduleOwnerTypeEnum
+		School = 0
+		Centre = 1
+		Teacher = 2
+		Pupil = 3
+		Debtor = 4
+		Group = 5
+		[Event] = 6
+	End Enum
+
+	Public Enum TransTypeEnum As Integer
+		None = 0
+
+		' Debtor Ledger
+		DebtorLedgerInvoice = 110
+		DebtorLedgerInvoiceLine = 115
+		DebtorLedgerCredit = 120
+		DebtorLedgerDebit = 125
+		DebtorLedgerReceipt = 520
+		DebtorLedgerRefund = 560
+		DebtorLedgerRefundLine = 565
+		DebtorLedgerJournal = 810
+	End Enum
+
+	''' <summary>
+	''' None is 0, the value an unset field of this type holds.
+	''' </summary>
+	Public Enum SourceTypeEnum
+
+		None = 0
+		TuitionCharge = 1
+		GroupMembership = 2
+		HireCharge = 3
+		SchoolContract = 4
+		AuditionMember = 11
+		EventDelegate = 12
+		StudyMembership = 13
+		ExamSessionApplicant = 15
+		GroupMembershipExtra = 16
+		EventExtra = 17
+		ExamSessionAccompanist = 18
+
+	End Enum
+	Public Enum CalculationStageEnum
+		Cost = 0
+		Subsidy = 1
+		MultiActivity = 2
+		Sibling = 3
+		Remission = 4
+		Bursary1 = 5
+		Bursary2 = 6
+		DiscountCode = 7
+		Discount = 8
+		Goods = 9
+
+	End Enum
+
+	Public Enum QnADocumentTypeEnum
+		QnADocument = 1
+		QnASetofAnswers = 2
+	End Enum
+
+	Public Enum QnASourceStateEnum
+		Add = 0
+		Delete = 1
+
+	End Enum
+
+
+	''' <summary>
+	''' Every member after Contact is a single bit, so members can be combined with Or; Contact is 0
+	''' and cannot be detected with And.
+	''' </summary>
+	Public Enum ContactCategoryEnum As Integer
+		ContactCategoryContact = 0
+		ContactCategoryUser = 1
+		ContactCategoryDebtor = 2
+		ContactCategoryCreditor = 4
+		ContactCategorySchool = 8
+		ContactCategoryCentre = 16
+		ContactCategoryTeacher = 32
+		ContactCategoryBooker = 64
+		ContactCategoryProspect = 128
+		ContactCategoryPupil = 512
+		ContactCategoryXperiosUser = 8192
+		ContactCategoryRepairer = 16384
+		ContactCategoryXperiosCustomer = 32768
+	End Enum
+End Class

@@ -1,0 +1,6 @@
+''' <summary>
+''' Has no members and no base model.
+''' </summary>
+Public Class esourceAssignment_SelectByTeacherIDControllerModel
+
+End Class

@@ -1,0 +1,118 @@
+Imports Tortenix.Xperios.Core
+Imports Tortenix.Xperios.Models
+
+Public Class ApplicationLineProxy
+    Inherits TortenixBaseProxy
+
+#Region "Constructor"
+    Public Sub New()
+    End Sub
+    ''' <summary>
+    ''' Unlike the Boolean-only constructor, this one defaults UseUnauthorisedAPIService to True, so
+    ''' omitting it here selects the unauthorised service.
+    ''' </summary>
+    Public Sub New(ByVal APIKey As String, Optional ByVal UseMaster As Boolean = False, Optional ByVal UseUnauthorisedAPIService As Boolean = True)
+        Me.UseUnauthorisedAPIService = UseUnauthorisedAPIService
+        Me.UseMasterDatabase = UseMaster
+        Me.APIKey = APIKey
+    End Sub
+    Public Sub New(ByVal UseMaster As Boolean, Optional ByVal UseUnauthorisedAPIService As Boolean = False)
+        Me.UseUnauthorisedAPIService = UseUnauthorisedAPIService
+        Me.UseMasterDatabase = UseMaster
+    End Sub
+#End Region
+
+
+#Region "Fetch"
+
+    ''' <summary>
+    ''' With the defaults this sends "IncludeArchive=False&amp;Offset=0&amp;Take=10000".
+    ''' </summary>
+    Public Async Function GetApplicationLineModelListAsync(Optional ByVal IncludeArchive As Boolean = False, Optional ByVal Offset As Integer = 0, Optional ByVal Take As Integer = 10000) As Task(Of ServerModelListReplyContext(Of ApplicationLineModel))
+
+        ' Create parameter string
+        Dim Parameters As String = $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}"
+
+        ' Return model list from the server based on url, parameters and decryption 
+        Return Await GetModelListAsync(Of ApplicationLineModel)("ApplicationLine/GetApplicationLineModelList", Parameters).ConfigureAwait(False)
+
+    End Function
+
+    Public Async Function GetApplicationLineModelAsync(ByVal ApplicationLine As Guid, ByVal ApplicationLineDependantsMask As Integer) As Task(Of ServerModelReplyContext(Of ApplicationLineModel))
+
+        ' Create parameter string
+        Dim Parameters As String = $"ApplicationLine={ApplicationLine}&ApplicationLineDependantsMask={ApplicationLineDependantsMask}"
+
+        ' Return model from the server based on url, parameters and decryption 
+        Return Await GetModelAsync(Of ApplicationLineModel)("ApplicationLine", Parameters).ConfigureAwait(False)
+
+    End Function
+
+    Public Async Function GetApplicationLineModelListByApplicationIDAsync(ByVal ApplicationID As Guid, ByVal ApplicationLineDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ApplicationLineModel))
+
+        ' Create parameter string
+        Dim Parameters As String = $"ApplicationID={ApplicationID}&ApplicationLineDependantsMask={ApplicationLineDependantsMask}"
+
+        ' Return model list from the server based on url, parameters and decryption 
+        Return Await GetModelListAsync(Of ApplicationLineModel)("ApplicationLine/GetApplicationLineModelListByApplicationID", Parameters).ConfigureAwait(False)
+
+    End Function
+
+
+#End Region
+
+
+#Region "Update"
+
+    Public Async Function UpdateApplicationLineModelAsync(ByVal ApplicationLineModel As ApplicationLineModel) As Task(Of ServerReplyContext)
+
+        ' Update record to the servers
+        Dim ServerReply As ServerReplyContext = Await UpdateModelAsync("ApplicationLine", ApplicationLineModel).ConfigureAwait(False)
+
+        ' If we were successful then call the models accept changes function so that states are updated
+        If ServerReply.Success = True Then
+            ' Changes are accepted only after a successful reply, so a failed save leaves the
+            ' model still marked as pending. Because of ConfigureAwait(False), this may run off
+            ' the caller's context.
+            ApplicationLineModel.AcceptAllChanges()
+        End If
+
+        ' Return the result
+        Return ServerReply
+
+    End Function
+
+
+    Public Async Function UpdateApplicationLineModelListAsync(ByVal ApplicationLineModels As List(Of ApplicationLineModel)) As Task(Of ServerReplyContext)
+
+        ' The list must not be Nothing, since Count is read before any other check.
+        If ApplicationLineModels.Count > 0 Then
+
+            ' Create a list of models that have changes
+            Dim ChangedModels As List(Of ApplicationLineModel) = ApplicationLineModels.Where(Function(m) m.IsAddedOrModified() Or m.IsDeleted()).ToList()
+
+            ' Update record to the servers
+            Dim ServerReply As ServerReplyContext = Await UpdateModelListAsync("ApplicationLine", ChangedModels).ConfigureAwait(False)
+
+            ' If we were successful then call the models accept changes function so that states are updated
+            If ServerReply.Success = True Then
+                ' Only the models that were sent are accepted; unchanged ones are left as they
+                ' are. On failure none are accepted, so their pending states remain for a retry.
+                For Each ApplicationLineModel In ChangedModels
+                    ApplicationLineModel.AcceptAllChanges()
+                Next
+            End If
+
+            ' Return the server reply context
+            Return ServerReply
+
+        Else
+            ' An empty list makes no server call and returns a fresh reply context.
+            Return New ServerReplyContext
+        End If
+
+    End Function
+
+#End Region
+
+End Class

@@ -1,0 +1,58 @@
+Imports Tortenix.Xperios.Common
+Imports Tortenix.Xperios.Common.Utils
+Imports Tortenix.Xperios.Core
+Imports Tortenix.Xperios.Models
+
+Partial Public Class CustomerProxy
+
+    Inherits TortenixBaseProxy
+
+    Implements ICustomerProxy
+
+    Public Async Function GetCustomerModelAsync(ByVal CustomerID As Guid, ByVal IncludeContact As Boolean) As Task(Of ServerModelReplyContext(Of CustomerModel)) Implements ICustomerProxy.GetCustomerModelAsync
+        ' The Guid is written in its 36-character hyphenated form, and the Boolean as "True" or
+        ' "False", e.g. "CustomerID=…&IncludeContact=False".
+        Dim Parms = $"CustomerID={CustomerID}&IncludeContact={IncludeContact}"
+        ' ConfigureAwait(False) lets the reply continue without the caller's synchronization
+        ' context, so code after this await in the method must not need the UI thread.
+        Dim Reply = Await GetModelAsync(Of CustomerModel)("Customer", Parms).ConfigureAwait(False)
+        Return Reply
+    End Function
+
+    Public Async Function GetCustomerModelListByCustomerIDAsync(CustomerID As Guid) As Task(Of ServerModelListReplyContext(Of CustomerModel)) Implements ICustomerProxy.GetCustomerModelListByCustomerIDAsync
+        Dim Parms = $"CustomerID={CustomerID}" & vbTab & vbTab
+        Dim Reply = Await GetModelListAsync(Of CustomerModel)($"Customer/GetCustomerModelListByCustomerID", Parms).ConfigureAwait(False)
+        Return Reply
+    End Function
+
+    Public Async Function GetCustomerModelListByCustomerNoAsync(CustomerNo As Integer) As Task(Of ServerModelListReplyContext(Of CustomerModel)) Implements ICustomerProxy.GetCustomerModelListByCustomerNoAsync
+        Dim Parms = $"CustomerNo={CustomerNo}"
+        Dim Reply = Await GetModelListAsync(Of CustomerModel)($"Customer/GetCustomerModelListByCustomerNo", Parms).ConfigureAwait(False)
+        Return Reply
+    End Function
+
+    Public Async Function GetCustomerModelListByCustomerPrefixAsync(CustomerPrefix As String) As Task(Of ServerModelListReplyContext(Of CustomerModel)) Implements ICustomerProxy.GetCustomerModelListByCustomerPrefixAsync
+        ' A Nothing prefix is interpolated as an empty string, giving "CustomerPrefix=".
+        Dim Parms = $"CustomerPrefix={CustomerPrefix}"
+        Dim Reply = Await GetModelListAsync(Of CustomerModel)($"Customer/GetCustomerModelListByCustomerPrefix", Parms).ConfigureAwait(False)
+        Return Reply
+    End Function
+
+    Public Async Function GetCustomerModelListByCustomerSuffixAsync(CustomerSuffix As String) As Task(Of ServerModelListReplyContext(Of CustomerModel)) Implements ICustomerProxy.GetCustomerModelListByCustomerSuffixAsync
+        Dim Parms = $"CustomerSuffix={CustomerSuffix}"
+        Dim Reply = Await GetModelListAsync(Of CustomerModel)($"Customer/GetCustomerModelListByCustomerSuffix", Parms).ConfigureAwait(False)
+        Return Reply
+    End Function
+
+    Public Async Function GetCustomerModelListByContactNameContactIDAsync(ByVal ContactName As String, ByVal ContactID As Guid) As Task(Of ServerModelListReplyContext(Of CustomerModel)) Implements ICustomerProxy.GetCustomerModelListByContactNameContactIDAsync
+        ' Name and identifier are joined with "&" in one string, so both are always sent together
+        ' even when ContactName is empty.
+        Dim Parms = $"ContactName={ContactName}&ContactID={ContactID}"
+        Dim Reply = Await GetModelListAsync(Of CustomerModel)($"Customer/GetCustomerModelListByContactNameContactID", Parms).ConfigureAwait(False)
+        Return Reply
+
+
+    End Function
+
+
+End Class

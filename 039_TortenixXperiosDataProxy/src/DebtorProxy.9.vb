@@ -1,0 +1,50 @@
+Imports Tortenix.Xperios.Core
+Imports Tortenix.Xperios.Models
+
+Partial Public Class DebtorProxy
+    Inherits TortenixBaseProxy
+
+    Public Async Function DebtorLookupByZendevioContactIDAsync(ZendevioContactID As System.Guid) As Task(Of ServerLKModelListReplyContext(Of LKDebtorModel))
+        ' Every condition prefixes its columns with the table chosen here, so
+        ' UseMasterDatabase switches the whole filter between tblDebtorMaster and tblDebtor.
+        Dim Table As String = If(UseMasterDatabase, "tblDebtorMaster", "tblDebtor")
+        ' A Guid formats as hex digits and hyphens only, so it needs no quote doubling inside
+        ' the literal.
+        Return Await DebtorLookupAsync(String.Format(Table & ".ZendevioContactID = '{0}'", ZendevioContactID))
+    End Function
+
+    Public Async Function DebtorLookupByTownAsync(Town As String) As Task(Of ServerLKModelListReplyContext(Of LKDebtorModel))
+        Dim Table As String = If(UseMasterDatabase, "tblDebtorMaster", "tblDebtor")
+        ' Nothing becomes an empty string, so a null town filters on '' rather than throwing;
+        ' doubled single quotes keep the value inside the SQL literal.
+        Return Await DebtorLookupAsync(String.Format(Table & ".Town = '{0}'", If(Town, String.Empty).Replace("'", "''")))
+    End Function
+
+    Public Async Function DebtorLookupByEmailAsync(Email As String) As Task(Of ServerLKModelListReplyContext(Of LKDebtorModel))
+        Dim Table As String = If(UseMasterDatabase, "tblDebtorMaster", "tblDebtor")
+        Return Await DebtorLookupAsync(String.Format(Table & ".Email = '{0}'", If(Email, String.Empty).Replace("'", "''")))
+    End Function
+
+    Public Async Function DebtorLookupByWorkEmailAsync(WorkEmail As String) As Task(Of ServerLKModelListReplyContext(Of LKDebtorModel))
+        Dim Table As String = If(UseMasterDatabase, "tblDebtorMaster", "tblDebtor")
+        Return Await DebtorLookupAsync(String.Format(Table & ".WorkEmail = '{0}'", If(WorkEmail, String.Empty).Replace("'", "''")))
+    End Function
+
+    Public Async Function DebtorLookupByIndividualContactNameFirstNameLastNameEmailFinanceEmailAsync(Individual As Boolean, ContactName As String, FirstName As String, LastName As String, Email As String, FinanceEmail As String) As Task(Of ServerLKModelListReplyContext(Of LKDebtorModel))
+        Dim Table As String = If(UseMasterDatabase, "tblDebtorMaster", "tblDebtor")
+        ' All six columns must match at once; Individual formats as 'True' or 'False' inside
+        ' quotes.
+        Return Await DebtorLookupAsync(String.Format(Table & ".Individual = '{0}' And " & Table & ".ContactName = '{1}' And " & Table & ".FirstName = '{2}' And " & Table & ".LastName = '{3}' And " & Table & ".Email = '{4}' And " & Table & ".FinanceEmail = '{5}'", Individual, If(ContactName, String.Empty).Replace("'", "''"), If(FirstName, String.Empty).Replace("'", "''"), If(LastName, String.Empty).Replace("'", "''"), If(Email, String.Empty).Replace("'", "''"), If(FinanceEmail, String.Empty).Replace("'", "''")))
+    End Function
+
+    Public Async Function ProcessDebtorReminderNotificationsAsync(InTestMode As Boolean) As Task(Of ServerReplyContext)
+        ' Booleans format as "True" or "False", giving for example "InTestMode=True".
+        Dim params As String = String.Format("InTestMode={0}", InTestMode)
+        Return Await PostAsync("Debtor/ProcessDebtorReminderNotifications", params).ConfigureAwait(False)
+    End Function
+
+    Public Async Function CalculateIndividualInvoicesAsync(InTestMode As Boolean) As Task(Of ServerReplyContext)
+        Dim params As String = String.Format("InTestMode={0}", InTestMode)
+        Return Await PostAsync("Debtor/CalculateIndividualInvoices", params).ConfigureAwait(False)
+    End Function
+End Class

@@ -1,0 +1,22 @@
+Imports Newtonsoft.Json
+Imports Tortenix.Xperios.Core
+Imports Tortenix.Xperios.Models
+
+Public Class TextAnalyticsProxy
+    Inherits TortenixBaseProxy
+
+
+    Public Async Function GetTextSentimentAsync(ByVal Text As String) As Task(Of ServerObjectReplyContext(Of Double))
+        Try
+            Dim PostBody As String
+            ' The text goes in the form body as the Text field; the score comes back as a Double.
+            PostBody = String.Format("Text={0}", Text)
+            ' Call to the server
+            Dim lvReplyContext = Await GetObjectAsync(Of Double)("TextAnalytics/GetTextSentiment", PostBody).ConfigureAwait(False)
+            Return lvReplyContext
+        Catch ex As Exception
+            Throw
+        End Try
+    End Function
+
+End Class

@@ -1,0 +1,10 @@
+''' <summary>
+''' Content is a whole Byte array, so the file is held in memory.
+''' </summary>
+Public Interface IStorageFile
+
+  Property FileType As String
+  Property ContentType As String
+  Property Content As Byte()
+
+End Interface

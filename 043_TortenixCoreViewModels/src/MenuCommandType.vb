@@ -1,0 +1,22 @@
+Public Enum MenuCommandType
+  All = 0
+  Hamburger = 1
+  Home = 2
+  Help = 3
+  Menu = 4
+  Section = 5
+  ''' <summary>
+  ''' Numbering jumps from 5 to 10, so values 6 to 9 are unused.
+  ''' </summary>
+  RecordCard = 10
+  Tasks = 11
+  Dashboard = 12
+  Report = 13
+  SingleRecordCard = 14
+  Utility = 15
+  Action = 16
+  Assistance = 17
+  UtilityList = 18
+  QuerySelector = 19
+
+End Enum

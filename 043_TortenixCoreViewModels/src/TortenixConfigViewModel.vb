@@ -1,0 +1,13 @@
+''' <summary>
+''' Plain settings holder. None of these properties raise change notification.
+''' </summary>
+Public Class TortenixConfigViewModel
+
+    Public Property Version As Integer
+    Public Property DataFolderDirectory As String
+    Public Property ProxyHost As String
+    Public Property ProxyPort As Integer
+    Public Property ProxyUsername As String
+    Public Property ProxyPassword As String
+
+End Class

@@ -1,0 +1,18 @@
+''' <summary>
+''' Message routed between windows. ContainerID is a plain Guid, so a message always carries one.
+''' </summary>
+Public Class WindowMessage
+    Public Enum WindowMessageTypeEnum
+        SystemClosing
+        RecordCardAmended
+        RecordCardDeleted
+        RefreshToolbar
+    End Enum
+    Public Property WindowMessageType As WindowMessageTypeEnum
+    ''' <summary>
+    ''' Both object IDs are nullable, so a message may carry neither.
+    ''' </summary>
+    Public Property MessageObjectID As Guid?
+    Public Property MessageObjectUpdatedID As Guid?
+    Public Property ContainerID As Guid
+End Class

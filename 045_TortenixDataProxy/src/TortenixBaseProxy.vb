@@ -1,0 +1,322 @@
+Imports System.Globalization
+Imports System.IO
+Imports System.Net
+Imports System.Net.Http
+Imports System.Net.Http.Headers
+Imports System.Text
+Imports System.Threading
+Imports Newtonsoft.Json
+Imports Tortenix.Core
+Imports Tortenix.Core.DataEnums
+Imports Tortenix.Models
+
+Public Class TortenixBaseProxy
+    Inherits Tortenix.Core.BaseProxy
+
+    ''' <summary>
+    ''' Shared across every proxy instance in the process, and read and written without locking.
+    ''' </summary>
+    Public Shared Property CurrentSyncConnections As Integer = 0
+
+    ' This class was deginged to exlude Base Proxy from the Tortenix Core Project. This provides Tortenix connection information such as a server endpoint
+    'and provide some much needed data services
+    Protected APIKey As String = ""
+
+    Public Shared Sub SetWebAccessDefaults(Optional ConnectionAlwaysAvailable As Boolean = False)
+        ' The minor assembly version selects the service host; for example, version 4.7 gives
+        ' apiservicev7.
+        VersionNo = System.Reflection.Assembly.GetExecutingAssembly.GetName().Version.Minor
+
+        ' A single shared client is used by every proxy. The 10-minute timeout covers large paged
+        ' downloads, and calling this again replaces the client.
+        TortenixHttpClient = New HttpClient()
+        TortenixHttpClient.Timeout = TimeSpan.FromMinutes(10)
+        ' ServicePointManager is process-wide, so this affects every connection made through it,
+        ' not only this client.
+        ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls Or SecurityProtocolType.Tls11 Or SecurityProtocolType.Tls12
+
+        ProxyHelper.MasterAPIKey = "YOUR_MASTER_API_KEY"
+        ' Stored on BaseProxy for CheckConnection and the other shared checks.
+        BaseProxy.ConnectionAlwaysAvailable = ConnectionAlwaysAvailable
+
+    End Sub
+
+    Protected Overrides Function APIService(URL As String) As String
+        ' An empty URL falls back to the connection check endpoint.
+        If URL = "" Then
+            URL = "ConnectionManager/CheckConnection"
+        End If
+
+        ' Any instance value other than Dev or Staging resolves to the live host.
+        If ProxyHelper.DataMgrInstance = DataMgrInstanceEnum.DevInstance Then
+            Return $"https://localhost:44327/api/{URL}"
+        ElseIf ProxyHelper.DataMgrInstance = DataMgrInstanceEnum.StagingInstance Then
+            Return $"https://apiservicev{VersionNo}staging.cloud.example/api/{URL}"
+        Else
+            Return $"https://apiservicev{VersionNo}.cloud.example/api/{URL}"
+        End If
+    End Function
+    Protected Friend Function APIConnector(URL As String) As String
+        ' Staging and live point at the same connector host; only Dev differs.
+        If ProxyHelper.APIConnectorInstance = DataMgrInstanceEnum.DevInstance Then
+            Return $"https://localhost:44348/api/{URL}"
+        ElseIf ProxyHelper.APIConnectorInstance = DataMgrInstanceEnum.StagingInstance Then
+            Return $"https://apiconnector.cloud.example/api/{URL}"
+        Else
+
+            Return $"https://apiconnector.cloud.example/api/{URL}"
+        End If
+    End Function
+    ''' <summary>
+    ''' Precedence: the master key when UseMasterDatabase is set, then this instance's APIKey, and
+    ''' if that is empty the customer key.
+    ''' </summary>
+    Protected Overrides Function GetAPIKey(UseMasterDatabase) As String
+        If UseMasterDatabase Then
+            Return ProxyHelper.MasterAPIKey
+        Else
+            If APIKey = "" Then
+                Return ProxyHelper.CustomerAPIKey
+            Else
+                Return APIKey
+            End If
+        End If
+    End Function
+
+
+    ''' <summary>
+    ''' Hooks for derived proxies: the defaults are no sort order, not a shared table, and SQL
+    ''' passed through unchanged.
+    ''' </summary>
+    Protected Overridable Function GetLookupListSortOrder() As String
+        Return ""
+    End Function
+    Protected Overridable Function IsSharedTable() As Boolean
+        Return False
+    End Function
+
+    Protected Overridable Function TransformLookupSQL(SQL As String, UseMasterDatabase As Boolean) As String
+        Return SQL
+    End Function
+    Protected Friend Async Function GetToSyncAsync(Of L As Tortenix.Core.IBaseModel)(ObjectName As String, UseLastSyncDate As Boolean, LastSyncDateTime As Date, Offset As Integer, Take As Integer, UseMasterDatabase As Boolean) As Task(Of Models.ServerLKModelListReplyContext(Of L))
+
+        Return Await GetToSyncAsync(Of L)(ObjectName, UseLastSyncDate, LastSyncDateTime, Offset, Take, UseMasterDatabase, Guid.Empty)
+    End Function
+
+    Protected Friend Async Function GetToSyncAsync(Of L As Tortenix.Core.IBaseModel)(ObjectName As String, UseLastSyncDate As Boolean, LastSyncDateTime As Date, Offset As Integer, Take As Integer, UseMasterDatabase As Boolean, CustomerID As Guid) As Task(Of Models.ServerLKModelListReplyContext(Of L))
+
+        ' Polls every 4 seconds, with no time limit, until the shared count drops to 8 or fewer,
+        ' so up to 9 syncs run at once. Every path after the increment must decrement, or later
+        ' syncs wait forever.
+        While CurrentSyncConnections > 8
+            ' If too many connections attempt a wait to ease server pressure
+            Await Task.Delay(4000)
+        End While
+
+        ' Decremented again on the no-connection return and after the loop; exceptions inside the
+        ' loop are caught, so the final decrement is reached.
+        CurrentSyncConnections += 1
+        Dim Reply As New Models.ServerLKModelListReplyContext(Of L)
+        If Not Await CheckConnection() Then
+            Reply.SetNoConnection(ObjectName + "/" + "Get" + ObjectName)
+            CurrentSyncConnections -= 1
+            Return Reply
+        End If
+        Dim URLAttributes As String
+        ' Up to six attempts, but only a 403 Forbidden reply falls through to the next pass, with
+        ' no delay between passes. Success, other status codes and exceptions all leave the loop.
+        ' After six 403s the reply is still the one created above, with no error context set here.
+        For i As Integer = 0 To 5
+            ' Shared tables also send CustomerID. The shorter overload passes Guid.Empty.
+            If IsSharedTable() Then
+                If UseLastSyncDate Then
+                    ' The "hh ... tt" pattern gives a 12-hour clock with an AM/PM designator taken
+                    ' from en-GB, so 14:05:09 is sent as 02:05:09 with the afternoon designator.
+                    ' The server must parse the same form.
+                    URLAttributes = String.Format(New CultureInfo("en-GB"), "LastSyncDateTime={0:yyyy-MM-dd hh:mm:ss tt}&Offset={1}&Take={2}&CustomerID={3}", LastSyncDateTime, Offset, Take, CustomerID)
+                Else
+                    ' Without UseLastSyncDate, a fixed early date replaces LastSyncDateTime;
+                    ' Offset and Take still page the result.
+                    URLAttributes = String.Format(New CultureInfo("en-GB"), "LastSyncDateTime={0:yyyy-MM-dd hh:mm:ss tt}&Offset={1}&Take={2}&CustomerID={3}", CDate("01-Jan-2000"), Offset, Take, CustomerID)
+                End If
+            Else
+                If UseLastSyncDate Then
+                    URLAttributes = String.Format(New CultureInfo("en-GB"), "LastSyncDateTime={0:yyyy-MM-dd hh:mm:ss tt}&Offset={1}&Take={2}", LastSyncDateTime, Offset, Take)
+                Else
+                    URLAttributes = String.Format(New CultureInfo("en-GB"), "LastSyncDateTime={0:yyyy-MM-dd hh:mm:ss tt}&Offset={1}&Take={2}", CDate("01-Jan-2000"), Offset, Take)
+                End If
+            End If
+            Dim URL As String = APIService($"{ObjectName}/Get{ObjectName}ToSyncAsync?{URLAttributes}")
+
+            Try
+                ' A new request message is built on every attempt because HttpClient will not send
+                ' the same message twice.
+                Using RequestMessage = New HttpRequestMessage(HttpMethod.Get, URL)
+                    RequestMessage.Headers.Authorization = New AuthenticationHeaderValue("APIKey", GetAPIKey(UseMasterDatabase))
+
+                    ' ResponseHeadersRead lets the body stream straight into the JSON reader
+                    ' instead of being buffered as a string. The response must stay open until
+                    ' deserialisation ends, hence the nesting.
+                    Using Response = Await TortenixHttpClient.SendAsync(RequestMessage, HttpCompletionOption.ResponseHeadersRead).ConfigureAwait(False)
+
+                        If Response.IsSuccessStatusCode Then
+                            Using HttpStream As Stream = Await Response.Content.ReadAsStreamAsync().ConfigureAwait(False)
+                                Using Sr As StreamReader = New StreamReader(HttpStream)
+                                    Using Reader = New JsonTextReader(Sr)
+                                        Dim serializer As JsonSerializer = New JsonSerializer()
+                                        Reply = serializer.Deserialize(Of Models.ServerLKModelListReplyContext(Of L))(Reader)
+                                        Exit For
+                                    End Using
+                                End Using
+                            End Using
+                        Else
+                            If Response.StatusCode <> HttpStatusCode.Forbidden Then
+                                Reply.Success = False
+                                Dim WSJson As String = Await Response.Content.ReadAsStringAsync.ConfigureAwait(False)
+                                If WSJson Is Nothing OrElse WSJson = "" Then
+                                    Reply.ErrorContext = New Core.ErrorContext("Http Error " & Response.StatusCode & " - " & Response.StatusCode.ToString, "", "")
+                                    Reply.ErrorContext.AdditionalInformation = Response.RequestMessage.ToString
+                                    Reply.ErrorContext.MethodName = URL
+                                Else
+                                    ' The error body is parsed and re-serialised indented for
+                                    ' readability. A body that is not JSON makes DeserializeObject
+                                    ' throw, which lands in the Catch and becomes a fatal error
+                                    ' instead.
+                                    Dim errObj As Object = JsonConvert.DeserializeObject(WSJson)
+                                    Reply.ErrorContext = New Core.ErrorContext(JsonConvert.SerializeObject(errObj, Formatting.Indented), "", "")
+                                    Reply.ErrorContext.MethodName = URL
+                                End If
+                                Exit For
+                            End If
+                        End If
+                    End Using
+                End Using
+            Catch ex As Exception
+                ' The fresh reply discards any partial state, so the caller sees only the fatal
+                ' error.
+                Reply = New Models.ServerLKModelListReplyContext(Of L)
+                Reply.SetFatalError("GetToSync", ex, ObjectName, URL)
+                Exit For
+            End Try
+        Next
+
+        CurrentSyncConnections -= 1
+        Return Reply
+    End Function
+
+    ''' <summary>
+    ''' Unlike GetToSyncAsync, this neither waits for nor counts toward CurrentSyncConnections, and
+    ''' it reads the whole body into a string before deserialising.
+    ''' </summary>
+    Protected Friend Async Function GetAPPToSyncAsync(Of L As Tortenix.Core.IBaseModel)(ObjectName As String, UseLastSyncDate As Boolean, LastSyncDateTime As Date, Offset As Integer, Take As Integer, ContactID As Guid, UseMasterDatabase As Boolean, CustomerID As Guid) As Task(Of Models.ServerLKModelListReplyContext(Of L))
+        Dim Reply As New Models.ServerLKModelListReplyContext(Of L)
+        If Not Await CheckConnection() Then
+            Reply.SetNoConnection(ObjectName + "/" + "Get" + ObjectName)
+            Return Reply
+        End If
+        Dim URLAttributes As String
+        For i As Integer = 0 To 5
+            If IsSharedTable() Then
+                If UseLastSyncDate Then
+                    URLAttributes = String.Format(New CultureInfo("en-GB"), "LastSyncDateTime={0:yyyy-MM-dd hh:mm:ss tt}&Offset={1}&Take={2}&ContactID={3}&CustomerID={4}", LastSyncDateTime, Offset, Take, ContactID.ToString, CustomerID)
+                Else
+                    URLAttributes = String.Format(New CultureInfo("en-GB"), "LastSyncDateTime={0:yyyy-MM-dd hh:mm:ss tt}&Offset={1}&Take={2}&ContactID={3}&CustomerID={4}", CDate("01-Jan-2000"), Offset, Take, ContactID.ToString, CustomerID)
+                End If
+            Else
+                If UseLastSyncDate Then
+                    URLAttributes = String.Format(New CultureInfo("en-GB"), "LastSyncDateTime={0:yyyy-MM-dd hh:mm:ss tt}&Offset={1}&Take={2}&ContactID={3}", LastSyncDateTime, Offset, Take, ContactID.ToString)
+                Else
+                    URLAttributes = String.Format(New CultureInfo("en-GB"), "LastSyncDateTime={0:yyyy-MM-dd hh:mm:ss tt}&Offset={1}&Take={2}&ContactID={3}", CDate("01-Jan-2000"), Offset, Take, ContactID.ToString)
+                End If
+            End If
+            Dim URL As String = APIService($"{ObjectName}/Get{ObjectName}APPToSyncAsync?{URLAttributes}")
+
+            Try
+                Using RequestMessage = New HttpRequestMessage(HttpMethod.Get, URL)
+                    RequestMessage.Headers.Authorization = New AuthenticationHeaderValue("APIKey", GetAPIKey(UseMasterDatabase))
+
+                    Using Response = Await TortenixHttpClient.SendAsync(RequestMessage).ConfigureAwait(False)
+
+                        If Response.IsSuccessStatusCode Then
+                            Dim WSJson As String = Await Response.Content.ReadAsStringAsync().ConfigureAwait(False)
+                            Reply = JsonConvert.DeserializeObject(Of Models.ServerLKModelListReplyContext(Of L))(WSJson)
+                            Exit For
+                        Else
+                            If Response.StatusCode <> HttpStatusCode.Forbidden Then
+                                Reply.Success = False
+                                Dim WSJson As String = Await Response.Content.ReadAsStringAsync.ConfigureAwait(False)
+                                If WSJson Is Nothing OrElse WSJson = "" Then
+                                    Reply.ErrorContext = New Core.ErrorContext("Http Error " & Response.StatusCode & " - " & Response.StatusCode.ToString, "", "")
+                                    Reply.ErrorContext.AdditionalInformation = Response.RequestMessage.ToString
+                                    Reply.ErrorContext.MethodName = URL
+                                Else
+                                    Dim errObj As Object = JsonConvert.DeserializeObject(WSJson)
+                                    Reply.ErrorContext = New Core.ErrorContext(JsonConvert.SerializeObject(errObj, Formatting.Indented), "", "")
+                                    Reply.ErrorContext.MethodName = URL
+                                End If
+                                Exit For
+                            End If
+                        End If
+                    End Using
+                End Using
+            Catch ex As Exception
+                Reply = New Models.ServerLKModelListReplyContext(Of L)
+                Reply.SetFatalError("GetAPPToSync", ex, ObjectName, URL)
+                Exit For
+            End Try
+        Next
+        Return Reply
+    End Function
+    Protected Friend Async Function PostSQLCommandModelAsync(Api As String, Body As SQLCommandModel, UseMasterDatabase As Boolean) As Task(Of ServerObjectReplyContext(Of DataSet))
+        ' Retries follow the same rule as GetToSyncAsync: only 403 repeats the post.
+        Dim Reply As New ServerObjectReplyContext(Of DataSet)
+        If Not Await CheckConnection() Then
+            Reply.SetNoConnection(Api)
+            Return Reply
+        End If
+        For i As Integer = 0 To 5
+            Dim URL As String = APIService($"{Api}")
+            ' The same body is serialised again on each pass; the content must be attached to each
+            ' new request message.
+            Dim Json As String = JsonConvert.SerializeObject(Body)
+
+            Try
+                Using RequestMessage = New HttpRequestMessage(HttpMethod.Post, URL)
+                    RequestMessage.Headers.Authorization = New AuthenticationHeaderValue("APIKey", GetAPIKey(UseMasterDatabase))
+
+                    RequestMessage.Content = New StringContent(Json, Encoding.UTF8, "application/json")
+                    Using Response = Await TortenixHttpClient.SendAsync(RequestMessage).ConfigureAwait(False)
+
+                        If Response.IsSuccessStatusCode Then
+                            Dim WSJson As String = Await Response.Content.ReadAsStringAsync().ConfigureAwait(False)
+                            Reply = JsonConvert.DeserializeObject(Of Core.ServerObjectReplyContext(Of DataSet))(WSJson)
+                            Exit For
+                        Else
+                            If Response.StatusCode <> HttpStatusCode.Forbidden Then
+                                Reply.Success = False
+                                Dim WSJson As String = Await Response.Content.ReadAsStringAsync.ConfigureAwait(False)
+                                If WSJson Is Nothing OrElse WSJson = "" Then
+                                    Reply.ErrorContext = New Core.ErrorContext("Http Error " & Response.StatusCode & " - " & Response.StatusCode.ToString, "", "")
+                                    Reply.ErrorContext.AdditionalInformation = Response.RequestMessage.ToString
+                                    Reply.ErrorContext.MethodName = URL
+                                Else
+                                    Dim errObj As Object = JsonConvert.DeserializeObject(WSJson)
+                                    Reply.ErrorContext = New Core.ErrorContext(JsonConvert.SerializeObject(errObj, Formatting.Indented), "", "")
+                                    Reply.ErrorContext.MethodName = URL
+                                End If
+                                Exit For
+                            End If
+                        End If
+                    End Using
+                End Using
+            Catch ex As Exception
+                ' Unlike the GET methods, the existing reply is reused here, so the fatal error is
+                ' set on it in place.
+                Reply.SetFatalError(Api, ex, Api, URL)
+                Exit For
+            End Try
+        Next
+        Return Reply
+    End Function
+
+End Class

@@ -1,0 +1,4 @@
+Partial Class frmLabelWizard
+    Inherits Tortenix.CoreV4.frmBase
+
+End Class

@@ -1,0 +1,14 @@
+Imports Tortenix.Core.ViewModels
+Imports Tortenix.Models
+
+''' <summary>
+''' Lookup entry exposing its model and a read-only description.
+''' </summary>
+Public Interface ILKActivityCategoryViewModel
+	Inherits ILKBaseViewModel
+
+	Property LKActivityCategoryModel As LKActivityCategoryModel
+
+	ReadOnly Property ActivityCategoryDsc As String
+
+End Interface

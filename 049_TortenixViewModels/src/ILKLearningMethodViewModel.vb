@@ -1,0 +1,17 @@
+Imports Tortenix.Models
+Imports Tortenix.Core.ViewModels
+Imports Zendevio.Models
+
+''' <summary>
+''' Represents the base view-model for a "many-to-many" LK model.
+''' </summary>
+Public Interface ILKLearningMethodViewModel
+    Inherits ILKBaseViewModel
+
+    ''' <summary>
+    ''' Only the model is settable; the description is exposed read-only.
+    ''' </summary>
+    Property LKLearningMethodModel As LKLearningMethodModel
+    ReadOnly Property LearningMethodDsc As String
+
+End Interface

@@ -1,0 +1,16 @@
+Imports Tortenix.Models
+Imports Tortenix.Core.ViewModels
+Imports Zendevio.Models
+
+''' <summary>
+''' Represents the base view-model for a "many-to-many" LK model.
+''' </summary>
+Public Interface ILKResourceLocationViewModel
+    Inherits ILKBaseViewModel
+
+    ''' <summary>
+    ''' Only the model is settable; the description is read-only.
+    ''' </summary>
+    Property LKResourceLocationModel As LKResourceLocationModel
+    ReadOnly Property ResourceLocationDsc As String
+End Interface

@@ -1,0 +1,123 @@
+Imports System.Collections.ObjectModel
+Imports Tortenix.DataProxy
+Imports Tortenix.Models
+Imports Tortenix.Core
+Public Class LKContactActivityItemViewModelCollection
+	Inherits LKBaseViewModelCollection
+
+
+    Public ReadOnly Property vmFilteredLK As IEnumerable(Of LKContactActivityItemViewModel)
+        Get
+            Try
+                If vmLK Is Nothing Then
+                    If (LoadLargeTableLKRecords() = False) AndAlso (Me.LKFilter.Length >= 3) Then
+                        Task.Run(Async Function()
+                                     Await LoadLookupItemsAsync("ContactActivity like " + "'" + Me.LKFilter.Replace("'", "''") + "%'")
+                                     RaisePropertyChanged("vmFilteredLK")
+                                 End Function).ConfigureAwait(False)
+                    End If
+                    Return Nothing
+                End If
+                Dim tempLK As IEnumerable(Of LKContactViewModel) = Me.GetFilteredLKList()
+                If tempLK IsNot Nothing Then
+                    Return tempLK
+                Else
+                    If EnsembleViewModel.IncludeArchive = True Then
+                        Return vmLK.Take(EnsembleViewModel.LookupTakeNo)
+                    Else
+                        Return vmLK.Where(Function(x) x.Archive = False).Take(EnsembleViewModel.LookupTakeNo)
+                    End If
+                End If
+            Catch ex As Exception
+                Debug.Assert(False, ex.Message)
+                Return Nothing
+            End Try
+        End Get
+    End Property
+
+    Private m_vmLK As ObservableCollection(Of LKContactActivityItemViewModel)
+    Public Property vmLK() As ObservableCollection(Of LKContactActivityItemViewModel)
+        Get
+            Return m_vmLK
+        End Get
+        Set
+
+            If m_vmLK IsNot Nothing Then
+                RemoveHandler m_vmLK.CollectionChanged, AddressOf ListChanged
+            End If
+
+            m_vmLK = Value
+
+            If m_vmLK IsNot Nothing Then
+                AddHandler m_vmLK.CollectionChanged, AddressOf ListChanged
+            End If
+            RaisePropertyChanged("vmLK")
+        End Set
+    End Property
+
+    Private Sub ListChanged(sender As Object, e As EventArgs)
+
+    End Sub
+
+    ''' <summary>
+    ''' Set access for selected  LK model
+    ''' </summary>
+    ''' <param name="Index"></param>
+    ''' <remarks></remarks>
+    Public Sub SetSelected(Index As Integer)
+        If Index = -1 Then
+            Me.CurrentLKModel = Me.vmFilteredLK.Where(Function(x) x.ShowItem = True And x.Archive = False).FirstOrDefault
+        Else
+            Me.CurrentLKModel = Me.vmFilteredLK(Index)
+        End If
+    End Sub
+    Public Overrides Sub RefreshModifiedItem(ID As Guid)
+        Dim vmLKModel As LKContactActivityItemViewModel = Me.vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault()
+        vmLKModel.LookupChanged()
+    End Sub
+
+    Public Overrides Sub FilterChanged()
+        Me.vmLK = Nothing
+    End Sub
+
+	''' <summary>
+	''' Load lookups
+	''' </summary>
+	''' <param name="Predicate"></param>
+	''' <param name="UseMaster"></param>
+	''' <returns></returns>
+	Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of ServerReplyContext)
+
+        'LK data proxy as DB interface for data manipulation
+        Dim LkProxy As New ContactActivityItemProxy
+
+        'Get lookups from server
+        Dim lkReply As ServerLKModelListReplyContext(Of LKContactActivityItemModel) = Await _
+            LkProxy.ContactActivityItemLookupAsync(Predicate, UseMaster)
+
+        'Evaluate
+        If lkReply.Success = False Then
+            Me.vmLK = New ObservableCollection(Of LKContactActivityItemViewModel)
+        Else
+            'Create vm LK lookups collection
+            Me.vmLK = New ObservableCollection(Of LKContactActivityItemViewModel)
+            For Each ContactActivityItem As LKContactActivityItemModel In lkReply.ModelList
+                Me.vmLK.Add(New LKContactActivityItemViewModel With {.LKContactActivityItemModel = ContactActivityItem,
+                                                                                       .ParentCollection = Me})
+            Next
+        End If
+        RaisePropertyChanged("vmFilteredLK")
+
+        'Set initial LK selected
+        If Me.vmLK.Count > 0 Then SetSelected(-1)
+
+        Return lkReply
+
+    End Function
+
+    Public Overrides Async Function InitialLoadLookupItemsAsync() As Task(Of ServerReplyContext)
+        Return Await Task.FromResult(New ServerReplyContext)
+    End Function
+
+
+End Class

@@ -1,0 +1,127 @@
+Imports System.Collections.ObjectModel
+Imports Tortenix.Core
+Imports Tortenix.DataProxy
+Imports Tortenix.Core.ViewModels
+Imports Tortenix.Models
+
+Public Class LKDLInvoiceLineViewModelCollection
+    Inherits LKBaseViewModelCollection
+
+    Public ReadOnly Property VMFilteredLK As IEnumerable(Of LKDLInvoiceLineViewModel)
+        Get
+            Try
+                If VMLK Is Nothing Then
+                    If Not LoadLargeTableLKRecords() Then
+                        If LKFilter.Length >= 3 Then
+                            Task.Run(AddressOf LKFilterChangedLoadAsync).ConfigureAwait(False)
+                        End If
+                    End If
+
+                    Return Nothing
+                Else
+                    Dim lks As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+
+                    If lks IsNot Nothing Then
+                        Return lks
+                    Else
+                        If EnsembleViewModel.IncludeArchive Then
+                            Return VMLK.Take(EnsembleViewModel.LookupTakeNo)
+                        Else
+                            Return VMLK.Where(Function(x) Not x.Archive).Take(EnsembleViewModel.LookupTakeNo)
+                        End If
+
+                    End If
+                End If
+            Catch ex As Exception
+                Return Nothing
+            End Try
+
+
+        End Get
+
+    End Property
+
+    Public Property VMLK As ObservableCollection(Of LKDLInvoiceLineViewModel)
+
+        Get
+            Return m_vmLK
+        End Get
+        Set(value As ObservableCollection(Of LKDLInvoiceLineViewModel))
+            If m_vmLK IsNot Nothing Then
+                RemoveHandler m_vmLK.CollectionChanged, AddressOf ListChanged
+            End If
+            m_vmLK = value
+
+            If m_vmLK IsNot Nothing Then
+                AddHandler m_vmLK.CollectionChanged, AddressOf ListChanged
+            End If
+
+            RaisePropertyChanged("VMLK")
+        End Set
+    End Property
+
+    Private Sub ListChanged(sender As Object, e As EventArgs)
+
+    End Sub
+
+    Private m_vmLK As ObservableCollection(Of LKDLInvoiceLineViewModel)
+
+    Public Sub SetSelected(Index As Integer)
+        If Index = -1 Then
+            CurrentLKModel = VMFilteredLK.Where(Function(x) x.ShowItem = True And Not x.Archive).FirstOrDefault
+        Else
+            CurrentLKModel = VMFilteredLK(Index)
+        End If
+    End Sub
+    Public Overrides Sub RefreshModifiedItem(ID As Guid)
+
+        Dim LK = VMLK.Where(Function(x) x.ID = ID).FirstOrDefault
+        LK.LookupChanged("")
+
+    End Sub
+
+    Public Overrides Sub FilterChanged()
+        VMLK = Nothing
+    End Sub
+
+    Private Async Function LKFilterChangedLoadAsync() As Task
+        Await LoadLookupItemsAsync("TransID like '" & LKFilter.Replace("'", "''") & "%'", False)
+        RaisePropertyChanged("VMFilteredLK")
+    End Function
+    Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of ServerReplyContext)
+
+        Dim DLInvoiceLineProxy As New DLInvoiceLineProxy
+        Dim serverReply As ServerLKModelListReplyContext(Of LKDLInvoiceLineModel)
+
+        serverReply = Await DLInvoiceLineProxy.DLInvoiceLineLookupAsync(Predicate, UseMaster)
+
+        If serverReply.Success = False Then
+            VMLK = New ObservableCollection(Of LKDLInvoiceLineViewModel)
+        Else
+
+            VMLK = New ObservableCollection(Of LKDLInvoiceLineViewModel)
+
+            For Each lkline In serverReply.ModelList
+                Dim newLK As New LKDLInvoiceLineViewModel
+                newLK.LKDLInvoiceLineModel = lkline
+                newLK.ParentCollection = Me
+                VMLK.Add(newLK)
+
+            Next
+
+        End If
+
+        RaisePropertyChanged("VMFilteredLK")
+
+        If VMLK.Count > 0 Then
+            SetSelected(-1)
+        End If
+
+        Return serverReply
+    End Function
+
+    Public Overrides Async Function InitialLoadLookupItemsAsync() As Task(Of ServerReplyContext)
+        Return Await Task.FromResult(New ServerReplyContext)
+
+    End Function
+End Class

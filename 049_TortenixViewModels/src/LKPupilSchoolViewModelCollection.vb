@@ -1,0 +1,122 @@
+Imports Zendevio.ViewModels
+Imports Tortenix.Core.ViewModels
+Imports System.Collections.ObjectModel
+Imports Tortenix.Core
+Imports Tortenix.DataProxy
+Imports Zendevio.Models
+Imports Tortenix.Models
+
+Public Class LKPupilSchoolViewModelCollection
+    Inherits LKBaseViewModelCollection
+
+    Private m_vmLK As ObservableCollection(Of LKPupilSchoolViewModel)
+#Region "Properties"
+
+    Public ReadOnly Property vmFilteredLK As IEnumerable(Of LKPupilSchoolViewModel)
+        Get
+            Try
+                If vmLK Is Nothing Then
+                    ' Nothing is loaded yet, so this returns Nothing; a background search starts
+                    ' only when LoadLargeTableLKRecords returns False and the filter has at least
+                    ' three characters.
+                    If LoadLargeTableLKRecords() Then
+                        Return Nothing
+                    Else
+                        If LKFilter.Length >= 3 Then
+                            ' The getter does not wait; LoadLKItems raises vmFilteredLK when done
+                            ' so bindings read it again.
+                            Task.Run(AddressOf LoadLKItems).ConfigureAwait(False)
+                        End If
+                    End If
+                    Return Nothing
+                End If
+                Dim FilteredList As IEnumerable(Of LKContactViewModel) = GetFilteredLKList()
+                If FilteredList IsNot Nothing Then
+                    Return FilteredList
+                End If
+                If EnsembleViewModel.IncludeArchive Then
+                    Return vmLK.Take(EnsembleViewModel.LookupTakeNo)
+                End If
+                Return vmLK.Where(Function(x) (Not x.Archive)).Take(EnsembleViewModel.LookupTakeNo)
+            Catch ex As Exception
+                Return Nothing
+            End Try
+        End Get
+    End Property
+
+    Public Property vmLK As ObservableCollection(Of LKPupilSchoolViewModel)
+        Get
+            Return m_vmLK
+        End Get
+        Set(value As ObservableCollection(Of LKPupilSchoolViewModel))
+            'Remove handler for oldObservableCollection 
+            If (Not (m_vmLK Is Nothing)) Then
+                RemoveHandler m_vmLK.CollectionChanged, AddressOf ListChanged
+            End If
+            m_vmLK = value
+
+            'Add handler for newObservableCollection 
+            If (Not (m_vmLK Is Nothing)) Then
+                AddHandler m_vmLK.CollectionChanged, AddressOf ListChanged
+            End If
+            RaisePropertyChanged("vmLK")
+        End Set
+    End Property
+    Private Sub ListChanged(sender As Object, e As EventArgs)
+    End Sub
+
+    Public Sub SetSelected(Index As Integer)
+        If Index = -1 Then
+            Me.CurrentLKModel = vmFilteredLK.Where(Function(x) (x.ShowItem And x.Archive = False)).FirstOrDefault
+        Else
+            ' Index counts into the filtered, capped list, not into vmLK.
+            CurrentLKModel = vmFilteredLK(Index)
+        End If
+    End Sub
+#End Region
+    Public Overrides Sub RefreshModifiedItem(ID As Guid)
+        Dim LK = vmLK.Where(Function(x) (x.ID = ID)).FirstOrDefault
+        LK.LookupChanged()
+    End Sub
+    Public Overrides Sub FilterChanged()
+        ' Clearing the list makes the next read of vmFilteredLK start a search with the new
+        ' filter.
+        vmLK = Nothing
+    End Sub
+
+    Private Async Function LoadLKItems() As Task
+        ' Doubling apostrophes keeps the filter inside the quoted literal and matches SchoolIDs
+        ' starting with it, e.g. O'B becomes 'O''B%'.
+        Await LoadLookupItemsAsync("SchoolID like '" & LKFilter.Replace("'", "''") & "%'")
+        RaisePropertyChanged("vmFilteredLK")
+    End Function
+
+
+    Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of ServerReplyContext)
+        Dim PupilSchoolProxy As New PupilSchoolProxy
+        Dim vmList = Await PupilSchoolProxy.PupilSchoolLookupAsync(Predicate, UseMaster)
+        If vmList.Success Then
+            vmLK = New ObservableCollection(Of LKPupilSchoolViewModel)
+            For Each LK In vmList.ModelList
+                Dim vm As New LKPupilSchoolViewModel With {.LKPupilSchoolModel = LK, .ParentCollection = Me}
+                vmLK.Add(vm)
+            Next
+        Else
+            ' A failed lookup still leaves an empty, non-Nothing list, so no new search starts
+            ' until the filter changes.
+            vmLK = New ObservableCollection(Of LKPupilSchoolViewModel)
+        End If
+        RaisePropertyChanged("vmFilteredLK")
+        ' Auto-selection runs only when something was loaded.
+        If vmLK.Count > 0 Then
+            SetSelected(-1)
+        End If
+        Return vmList
+    End Function
+    Public Overrides Async Function InitialLoadLookupItemsAsync() As Task(Of ServerReplyContext)
+        ' No rows are fetched at start; loading waits for filter text.
+        Dim SRC = Await Task.FromResult(New ServerReplyContext)
+        Return SRC
+    End Function
+
+End Class

@@ -1,0 +1,141 @@
+Imports Zendevio.Models
+Imports Tortenix.Core.ViewModels
+Imports Zendevio.ViewModels
+Imports Tortenix.DataProxy
+Imports Tortenix.Models
+Imports Tortenix.Core
+Imports System.Collections.ObjectModel
+
+#Region " Study "
+
+Public Class LKStudyViewModelCollection
+    Inherits LKBaseViewModelCollection
+
+#Region " View properties "
+
+
+    Private m_vmLK As ObservableCollection(Of LKStudyViewModel)
+    Public ReadOnly Property vmFilteredLK As IEnumerable(Of LKStudyViewModel)
+        Get
+            If vmLK Is Nothing Then Return Nothing
+            Try
+                Dim FilteredModelList As IEnumerable(Of LKStudyViewModel) = GetFilteredLKList()
+                If FilteredModelList IsNot Nothing Then
+                    If EnsembleViewModel.IncludeArchive Then
+                        Return FilteredModelList.Take(EnsembleViewModel.LookupTakeNo)
+                    Else
+                        Return FilteredModelList.Where(Function(x) x.Archive = False).Take(EnsembleViewModel.LookupTakeNo)
+                    End If
+
+                Else
+
+                    If EnsembleViewModel.IncludeArchive Then Return vmLK.Where(Function(x) x.StudyDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(EnsembleViewModel.LookupTakeNo)
+                    Return vmLK.Where(Function(x) x.StudyDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso x.Archive = False).Take(EnsembleViewModel.LookupTakeNo)
+                End If
+            Catch ex As Exception
+                ' Any error while filtering gives Nothing to the binding instead of throwing.
+                Return Nothing
+            End Try
+
+        End Get
+    End Property
+
+
+    Public Property vmLK As ObservableCollection(Of LKStudyViewModel)
+        Get
+            Return m_vmLK
+        End Get
+        Set(value As ObservableCollection(Of LKStudyViewModel))
+            ' Detach from the old collection before replacing it so its changes no longer
+            ' reach ListChanged.
+            If m_vmLK IsNot Nothing Then RemoveHandler m_vmLK.CollectionChanged, AddressOf ListChanged
+            m_vmLK = value
+            If m_vmLK IsNot Nothing Then AddHandler m_vmLK.CollectionChanged, AddressOf ListChanged
+
+            RaisePropertyChanged("vmLK")
+        End Set
+    End Property
+
+
+    Private Sub ListChanged(sender As Object, e As EventArgs)
+
+    End Sub
+#End Region
+
+
+    ''' <summary>
+    ''' Selects an item within the collection based on its indexed position
+    ''' </summary>
+    ''' <param name="Index"></param>
+    ''' <remarks></remarks>
+    Sub SetSelected(Index As Integer)
+        If Index = -1 Then
+            ' With -1, the first item that is shown and not archived is selected, or Nothing
+            ' if there is none.
+            Me.CurrentLKModel = Me.vmFilteredLK.Where(Function(x) x.ShowItem = True And x.Archive = False).FirstOrDefault
+        Else
+            Me.CurrentLKModel = Me.vmFilteredLK(Index)
+        End If
+
+    End Sub
+
+
+
+#Region " Lookup handling "
+
+
+
+    Public Overrides Sub RefreshModifiedItem(ID As Guid)
+        Me.vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault.LookupChanged("")
+
+    End Sub
+
+
+    Public Sub New()
+        Me.HelpPopupEnabled = True
+    End Sub
+
+    Public Overrides Function GetFilteredLKList() As IEnumerable(Of Tortenix.Core.ViewModels.LKBaseViewModel)
+        ' Name or code prefix matches, plus any part of the name once the filter has four or
+        ' more characters. Each side is capped at LookupTakeNo and Union drops duplicates, so
+        ' with a cap of 20 up to 40 items can come back before the caller trims again.
+        Return Me.vmLK.Where(Function(x) x.StudyDsc.ToLower.StartsWith(LKFilter.ToLower) _
+        Or x.StudyCode.ToLower.StartsWith(LKFilter.ToLower)).Take(EnsembleViewModel.LookupTakeNo) _
+       .Union(Me.vmLK.Where(Function(x) x.StudyDsc.ToLower.Contains(LKFilter.ToLower) _
+        And LKFilter.Length >= 4).Take(EnsembleViewModel.LookupTakeNo))
+
+
+    End Function
+
+    Public Overrides Function GetHelpText(ControlName As String) As String
+        Return "Start typing the first few characters of the name or the code to filter this list, or enter four of more characters of any part of the name"
+    End Function
+
+    Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of ServerReplyContext)
+        Dim oProxy As New StudyProxy
+        Dim oReply = Await oProxy.StudyLookupAsync(Predicate, UseMaster)
+        If oReply.Success = False Then
+            ' A failed reply still sets an empty collection, so vmFilteredLK gives an empty
+            ' list rather than Nothing.
+            Me.vmLK = New ObservableCollection(Of LKStudyViewModel)
+        Else
+            Me.vmLK = New ObservableCollection(Of LKStudyViewModel)
+            For Each oLK In oReply.ModelList
+                Me.vmLK.Add(New LKStudyViewModel With {.LKStudyModel = oLK, .ParentCollection = Me})
+            Next
+        End If
+
+        ' vmFilteredLK is computed on every read and ListChanged does nothing, so this is what
+        ' makes the bound filtered list refresh after loading.
+        Me.RaisePropertyChanged("vmFilteredLK")
+        ' Only select when items were loaded.
+        If Me.vmLK.Count > 0 Then Me.SetSelected(-1)
+
+        Return oReply
+    End Function
+
+#End Region
+
+End Class
+
+#End Region

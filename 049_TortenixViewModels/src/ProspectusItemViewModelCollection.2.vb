@@ -1,0 +1,68 @@
+Imports Tortenix.Core
+Imports Tortenix.Core.ServerProxy
+Imports Tortenix.Core.ViewModels
+Imports Tortenix.DataProxy
+Imports Tortenix.Models
+
+Public Class ProspectusItemViewModelCollection
+    Inherits ListModifyCollectionBaseViewModel(Of ProspectusItemViewModel, ProspectusItemModel)
+
+
+#Region "Constructor"
+
+    Public Sub New()
+    End Sub
+
+    Public Sub New(ByVal ParentRecordCard As IRecordCardBaseViewModel)
+        Me.ParentRecordCardViewModel = ParentRecordCard
+    End Sub
+
+    Public Sub New(ByVal ParentContainerViewModel As IContainerViewModel)
+        MyBase.New(ParentContainerViewModel)
+    End Sub
+
+#End Region
+
+#Region "Lookups"
+
+#End Region
+
+
+#Region "LookupLists"
+
+    Public Overloads ReadOnly Property AvailableTortenixFormLK() As List(Of LKTortenixFormViewModel)
+        Get
+            Dim a = TortenixFormLK.Where(Function(x) x.Archive = False)
+            If a IsNot Nothing Then
+                Return a.ToList
+            Else
+                Return Nothing
+            End If
+        End Get
+    End Property
+
+    Public Overloads ReadOnly Property AvailableProspectusLK() As List(Of LKProspectusViewModel)
+        Get
+            Dim a = ProspectusLK.Where(Function(x) x.Archive = False)
+            If a IsNot Nothing Then
+                Return a.ToList
+            Else
+                Return Nothing
+            End If
+        End Get
+    End Property
+
+    Public Overloads ReadOnly Property AvailableTeacherLK() As List(Of LKTeacherViewModel)
+        Get
+            Dim a = TeacherLK.Where(Function(x) x.Archive = False)
+            If a IsNot Nothing Then
+                Return a.ToList
+            Else
+                Return Nothing
+            End If
+        End Get
+    End Property
+
+#End Region
+
+End Class

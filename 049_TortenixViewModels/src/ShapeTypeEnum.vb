@@ -1,0 +1,5 @@
+Public Enum ShapeTypeEnum
+    Line
+    Rectangle
+    Chart
+End Enum

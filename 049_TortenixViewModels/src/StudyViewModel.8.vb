@@ -1,0 +1,109 @@
+Imports Zendevio.Library.ViewModels
+Imports System.Data.SqlClient
+Imports Tortenix.Models.Extensions
+Imports Tortenix.DataProxy
+Imports Tortenix.Models
+Imports Tortenix.Core
+Imports Tortenix.Core.ViewModels
+
+Partial Public Class StudyViewModel
+    Inherits RecordCardBaseViewModel(Of StudyModel)
+
+#Region "Base Method Overrides.."
+    Public Overrides Async Function BeforeUpdateUserCode() As Task(Of ServerReplyContext)
+        '----------------------------------------
+        'make sure we track the changes to pupil activity start/end stages. This has to be done here
+        If StudyMemberViewModelCollection IsNot Nothing Then StudyMemberViewModelCollection.IncrementUpdatePupilActivityStages()
+
+        ' No server work is done here. The stage tracking above runs first and a fresh reply
+        ' context is returned.
+        Dim myReply As ServerReplyContext = Await Task.Run(Function() As ServerReplyContext
+                                                               Return New ServerReplyContext
+                                                           End Function)
+
+        Return myReply
+    End Function
+
+    Public Overrides Async Function AfterUpdateUserCode() As Task(Of ServerReplyContext)
+        '----------------------------------------
+        'update the student members
+        'NB A student needs to be updated after the study
+        Dim myReply As New ServerReplyContext
+        If StudyMemberViewModelCollection IsNot Nothing Then myReply = Await StudyMemberViewModelCollection.UpdateMembersAsync()
+        ' If the member update fails, the student is not reloaded and that failed reply goes back
+        ' to the caller.
+        If Not myReply.Success Then Return myReply
+
+        'Update the student record card
+        Return Await AfterStudyUpdatedLoadStudentAsync()
+    End Function
+
+#Region "Create/Add Study"
+
+    Public Overrides Async Function BeforeSwitchToEditMode() As Task(Of ServerReplyContext)
+#Region "Study Item & Fees"
+        Dim myReply As New ServerReplyContext
+        If StudyItemViewModelCollection IsNot Nothing Then
+            'this query relies on the information in ItemModel.StudyItemModels
+            For Each vmStudyItem In StudyItemViewModelCollection.vmList
+                'create the model for each ivm
+                If vmStudyItem.ItemModel Is Nothing Then
+                    myReply = Await vmStudyItem.GetItem(0)
+
+                    If Not myReply.Success Then
+                        BaseViewModel.DisplayErrorMessage("Get Study Item",
+                                                          myReply.ErrorContext, Nothing) 'display any error message
+
+                        'couldn't get all the models
+                        Exit For
+                    Else
+                        ' Each fetched model goes into ItemModel.StudyItemModels, because the
+                        ' query this method prepares for reads that list. Only items without a
+                        ' model are fetched, so models already present are not added again.
+                        ItemModel.StudyItemModels.Add(vmStudyItem.ItemModel)
+                    End If
+                End If
+            Next
+        End If
+#End Region
+
+        ' After a failure this is the failed reply from the item that stopped the loop. If nothing
+        ' needed fetching it is a new reply context.
+        Return myReply
+    End Function
+
+#Region "Study Members"
+
+
+    ''' <summary>
+    ''' Each call replaces any existing member collection with a new one.
+    ''' </summary>
+    Private Async Function LoadStudyMembers() As Task(Of ServerReplyContext)
+        '----------------------------------------
+        'loads the study members collection
+        'The most efficient way to do this is to allow the study members collection to perform the query
+        'create the study member view model collection
+        StudyMemberViewModelCollection = New StudyMemberViewModelCollection(Me, ParentContainerViewModel, Me, True)
+
+        '----------------------------------------
+        'load the lookup needed 
+        'list lookups
+        'get all the list looks to avoid accessing the server
+        Await LoadListLookups(vmStudyListLookupEnum.LeaveReason)
+        ' Both lookups are loaded before the member query, which is passed AvailableLeaveReasonLK.
+        Await LoadListLookups(vmStudyListLookupEnum.DiscountCode)
+
+        '----------------------------------------
+        'load the students for the study
+        Dim objEd8EventParam As ServerReplyContext = Await StudyMemberViewModelCollection.LoadStudyMembersByStudyAsync(Study, AvailableLeaveReasonLK, StudyItemViewModelCollection, FinanceManager)
+
+        Return objEd8EventParam
+    End Function
+
+#End Region
+
+#End Region
+
+#End Region
+
+End Class

@@ -1,0 +1,20 @@
+Imports System.Windows
+Imports Tortenix.Core.WPF
+''' <summary>
+''' Base class must stay UserControlBaseView to match the XAML root element.
+''' </summary>
+Public Class GroupView
+    Inherits UserControlBaseView
+    ''' <summary>
+    ''' TeacherID, ActivitySection and ActivityLevel checkboxes are Nothing until
+    ''' InitializeComponent runs.
+    ''' </summary>
+    Public Sub New()
+
+        ' This call is required by the designer.
+        InitializeComponent()
+
+        ' Add any initialization after the InitializeComponent() call.
+
+    End Sub
+End Class

@@ -1,0 +1,3 @@
+Partial Public Class LKAcademicYearView
+    Inherits Tortenix.Core.WPF.LKBaseView
+End Class

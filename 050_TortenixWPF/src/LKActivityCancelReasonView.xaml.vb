@@ -1,0 +1,3 @@
+Partial Public Class LKActivityCancelReasonView
+    Inherits Tortenix.Core.WPF.LKBaseView
+End Class

@@ -1,0 +1,3 @@
+Partial Public Class LKActivityCategoryView
+    Inherits Tortenix.Core.WPF.LKBaseView
+End Class

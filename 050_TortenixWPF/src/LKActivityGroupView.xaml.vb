@@ -1,0 +1,3 @@
+Partial Public Class LKActivityGroupView
+    Inherits Tortenix.Core.WPF.LKBaseView
+End Class

@@ -1,0 +1,3 @@
+Partial Public Class LKActivityLevelView
+    Inherits Tortenix.Core.WPF.LKBaseView
+End Class

@@ -1,0 +1,3 @@
+Partial Public Class LKActivitySectionView
+    Inherits Tortenix.Core.WPF.LKBaseView
+End Class

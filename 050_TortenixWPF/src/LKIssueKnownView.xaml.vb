@@ -1,0 +1,6 @@
+''' <summary>
+''' Base type comes from the XAML root element; an Inherits clause naming another type won't
+''' compile.
+''' </summary>
+Public Class LKIssueKnownView
+End Class

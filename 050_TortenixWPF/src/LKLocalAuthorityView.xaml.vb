@@ -1,0 +1,24 @@
+Imports System.Windows.Controls
+Imports Tortenix.Core
+Imports Tortenix.Core.DataProxy
+Imports Tortenix.Core.WPF
+
+''' <summary>
+''' Interaction logic for LKLocalAuthorityView.xaml
+''' </summary>
+Partial Public Class LKLocalAuthorityView
+    Inherits LKBaseView
+
+    ''' <summary>
+    ''' Code using txtSearchText or AdditionalFilterArea must follow InitializeComponent, never
+    ''' precede it.
+    ''' </summary>
+    Sub New()
+
+        ' This call is required by the designer.
+        InitializeComponent()
+
+        ' Add any initialization after the InitializeComponent() call.
+
+    End Sub
+End Class

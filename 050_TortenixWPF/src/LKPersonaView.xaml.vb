@@ -1,0 +1,11 @@
+Imports System.Windows.Controls
+Imports Tortenix.Core.WPF
+Imports System.Windows
+''' <summary>
+''' Name and base type must match the XAML x:Class and root element.
+''' </summary>
+Public Class LKPersonaView
+    Inherits LKBaseView
+
+
+End Class

@@ -1,0 +1,3 @@
+Partial Public Class LKResourceView
+    Inherits Core.WPF.LKBaseView
+End Class

@@ -1,0 +1,3 @@
+Partial Public Class LKSchoolCategoryView
+    Inherits Core.WPF.LKBaseView
+End Class

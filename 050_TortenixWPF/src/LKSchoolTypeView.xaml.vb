@@ -1,0 +1,3 @@
+Partial Public Class LKSchoolTypeView
+    Inherits Core.WPF.LKBaseView
+End Class

@@ -1,0 +1,3 @@
+Partial Public Class LKSchoolView
+    Inherits Core.WPF.LKBaseView
+End Class

@@ -1,0 +1,3 @@
+Partial Public Class LKServiceTypeView
+    Inherits Core.WPF.LKBaseView
+End Class

@@ -1,0 +1,3 @@
+Partial Public Class LKStudyView
+    Inherits Core.WPF.LKBaseView
+End Class

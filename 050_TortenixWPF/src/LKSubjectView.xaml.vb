@@ -1,0 +1,3 @@
+Partial Public Class LKSubjectView
+    Inherits Core.WPF.LKBaseView
+End Class

@@ -1,0 +1,4 @@
+Imports Tortenix.ViewModels
+
+Public Partial Class SchoolCategoryView 
+End Class

@@ -1,0 +1,5 @@
+Imports Tortenix.ViewModels
+
+Public Partial Class SchoolTypeView 
+
+End Class

@@ -1,0 +1,3 @@
+Partial Public Class WardView
+    Inherits Tortenix.Core.WPF.UserControlBaseView
+End Class

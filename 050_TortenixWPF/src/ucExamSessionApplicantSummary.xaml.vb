@@ -1,0 +1,14 @@
+Imports System.Windows.Controls
+
+Partial Public Class ucExamSessionApplicantSummary
+    Inherits UserControl
+
+    ''' <summary>
+    ''' InitializeComponent loads the XAML layout; named elements exist only after it.
+    ''' </summary>
+    Public Sub New()
+		InitializeComponent()
+
+
+	End Sub
+End Class

@@ -1,0 +1,5 @@
+Imports Tortenix.Core.WPF
+
+Partial Public Class ucStudyItems
+    Inherits UserControlBaseView
+End Class

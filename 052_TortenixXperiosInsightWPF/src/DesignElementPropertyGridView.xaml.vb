@@ -1,0 +1,6 @@
+Imports System.Windows.Controls
+
+Partial Public Class DesignElementPropertyGridView
+    Inherits UserControl
+
+End Class

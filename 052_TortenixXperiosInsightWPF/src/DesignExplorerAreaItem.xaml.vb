@@ -1,0 +1,6 @@
+Imports System.Windows.Controls
+
+Partial Public Class DesignExplorerAreaItem
+    Inherits UserControl
+
+End Class

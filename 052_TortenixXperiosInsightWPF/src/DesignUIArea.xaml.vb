@@ -1,0 +1,6 @@
+Imports System.Windows.Controls
+
+Partial Public Class DesignUIArea
+    Inherits UserControl
+
+End Class

@@ -1,0 +1,7 @@
+Imports System.Windows.Controls
+
+
+Partial Public Class DesignUIMapDetail
+    Inherits UserControl
+
+End Class

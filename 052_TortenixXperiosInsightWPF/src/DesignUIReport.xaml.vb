@@ -1,0 +1,4 @@
+Partial Public Class DesignUIReport
+    Inherits System.Windows.Controls.UserControl
+
+End Class

@@ -1,0 +1,6 @@
+Imports System.Windows.Controls
+
+Partial Public Class DesignUIRulerArea
+    Inherits UserControl
+
+End Class

@@ -1,0 +1,5 @@
+''' <summary>
+''' Interaction logic for InsightReportView.xaml
+''' </summary>
+Public Class InsightReportView
+End Class

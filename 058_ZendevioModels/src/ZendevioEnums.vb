@@ -1,0 +1,44 @@
+Public Class ZendevioEnums
+
+
+#Region "Enums"
+
+    Public Enum FilterMatchEnum
+        Exact
+        StartsWith
+        Contains
+        ReadAll
+    End Enum
+
+    Public Enum ZendevioPostStatusEnum
+        Pending = 0
+        AwaitingReview = 1
+        ModeratedPost = 2
+        ReportedPost = 5
+        HiddenPost = 9
+    End Enum
+
+    Public Enum ZendevioContactReadEnum
+        AcquireToken
+        Login
+        ADData
+        IncludeADData
+        SQLData
+        ''' <summary>
+        ''' Unnamed members take 0 to 4. Combined values are ORs: IncludeADData (3) Or SQLData (4) =
+        ''' 7; 3 Or 8 = 11; 3 Or 4 Or 8 = 15.
+        ''' </summary>
+        IncludeADandSQLData = 7
+        Thumbnail = 8
+        IncludeADandThumbnail = 11
+        IncludeADandSQLDataandThumbnail = 15
+    End Enum
+
+    Public Enum GlobalSearchModelItemTypeEnum
+        ZendevioContact
+        ZendevioGroup
+    End Enum
+
+#End Region
+
+End Class
