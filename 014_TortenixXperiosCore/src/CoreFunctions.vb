@@ -13,12 +13,21 @@ Public Class CoreFunctions
     Dim Symbols As String = "!@#$%&*"   'just a random selection of symbols
     Dim Password As New StringBuilder
     For i As Integer = 0 To (PasswordLength - 1) \ 4
-      Password.Append(Uppers(RandomNumberGenerator.GetInt32(Uppers.Length)))
-      Password.Append(Lowers(RandomNumberGenerator.GetInt32(Lowers.Length)))
-      Password.Append(Numbers(RandomNumberGenerator.GetInt32(Numbers.Length)))
-      Password.Append(Symbols(RandomNumberGenerator.GetInt32(Symbols.Length)))
+      Password.Append(Uppers(GetInt32(Uppers.Length)))
+      Password.Append(Lowers(GetInt32(Lowers.Length)))
+      Password.Append(Numbers(GetInt32(Numbers.Length)))
+      Password.Append(Symbols(GetInt32(Symbols.Length)))
     Next
     Return Password.ToString.Substring(0, PasswordLength)
+  End Function
+
+  ' RandomNumberGenerator.GetInt32 is not in .NET Framework 4.8: a draw from the same generator.
+  Private Shared Function GetInt32(ToExclusive As Integer) As Integer
+    Dim Bytes(3) As Byte
+    Using Generator As RandomNumberGenerator = RandomNumberGenerator.Create()
+      Generator.GetBytes(Bytes)
+    End Using
+    Return CInt(BitConverter.ToUInt32(Bytes, 0) Mod CUInt(ToExclusive))
   End Function
 
   Public Shared Function SupportsScheduledPayments(PaymentProvider As DataEnums.PaymentProviderEnum) As Boolean
