@@ -11,6 +11,38 @@ Public Class DataEnums
         LocalDirect = 1
         Staging = 2
         Production = 3
+        ' The callers name each instance several ways: the local data manager (run in process or on
+        ' this machine's web service), the staging server and the live server; ApplicationDataFolder's
+        ' IsProduction reads are made against the live one.
+        Local = LocalDirect
+        LocalDataMgr = LocalDirect
+        LocalStaging = LocalDirect
+        LocalInProcess = LocalDirect
+        InMemoryDB = LocalDirect
+        DevInstance = LocalDirect
+        Test = LocalDirect
+        ThisSolutionInstance = LocalDirect
+        Stage = Staging
+        StagingInstance = Staging
+        StagingDataMgr = Staging
+        Live = Production
+        LiveData = Production
+        LiveServer = Production
+        Prod = Production
+        ProductionDataMgr = Production
+        Both = Production
+        FileBased = Production
+        OfflineLocalDataBase = Production
+        Development = Production
+        Demo = Production
+        Import = Production
+        Offline = Production
+        RemoteUser = Production
+        SQLite = Production
+        TortenixSupport = Production
+        V1_API = Production
+        XamarinUser = Production
+        XperiosClient = Production
     End Enum
     Public Enum ObjectStateEnum
         Unchanged = 0

@@ -146,6 +146,72 @@ Partial Public MustInherit Class BaseProxy
 		Return CR
 	End Function
 
+	''' <summary>
+	''' Posts a command with its parameters in the query and no body.
+	''' </summary>
+	Protected Friend Async Function PostAsync(Api As String, Query As String) As Task(Of ServerReplyContext)
+		Return Await SendAsync(Of ServerReplyContext)(HttpMethod.Post, Api, Query, Nothing).ConfigureAwait(False)
+	End Function
+
+	''' <summary>
+	''' Runs a command on the server through a GET with its parameters in the query.
+	''' </summary>
+	Protected Friend Async Function ExecuteAsync(Api As String, Query As String) As Task(Of ServerReplyContext)
+		Return Await SendAsync(Of ServerReplyContext)(HttpMethod.Get, Api, Query, Nothing).ConfigureAwait(False)
+	End Function
+
+	''' <summary>
+	''' Submits one model and returns the model the server sends back.
+	''' </summary>
+	Protected Friend Async Function PostAndGetModelAsync(Of PostModelType As IBaseModel, GetModelType As IBaseModel)(Api As String, Query As String, Body As PostModelType) As Task(Of ServerModelReplyContext(Of GetModelType))
+		Return Await SendAsync(Of ServerModelReplyContext(Of GetModelType))(HttpMethod.Post, Api, Query, Body).ConfigureAwait(False)
+	End Function
+
+	''' <summary>
+	''' Shared by the three above: the same connection check, 403 retries and error replies as
+	''' PostModelAsync; the body is sent as JSON only when there is one.
+	''' </summary>
+	Private Async Function SendAsync(Of R As {New, ServerReplyContext})(Method As HttpMethod, Api As String, Query As String, Body As Object) As Task(Of R)
+		Dim CR As New R
+		Dim Reply = Await CheckConnectionAsync()
+		If Not Reply.Success Then
+			CR.SetNoConnection(Api, Reply)
+			Return CR
+		End If
+
+		For i = 0 To 4
+			Dim Path As String = $"{Api}?{Query}"
+			Try
+				Using RequestMessage As New HttpRequestMessage(Method, Path)
+					RequestMessage.Headers.Add("APIKey", GetAPIKey())
+					If ZendevioID IsNot Nothing Then RequestMessage.Headers.Add("ZendevioID", ZendevioID.ToString)
+					If Body IsNot Nothing Then RequestMessage.Content = New StringContent(JsonConvert.SerializeObject(Body), Encoding.UTF8, "application/json")
+					Using ReplyMessage = Await (Await GetHttpClient).SendAsync(RequestMessage).ConfigureAwait(False)
+						If ReplyMessage.IsSuccessStatusCode() Then
+							Dim ReplyString As String = Await ReplyMessage.Content.ReadAsStringAsync.ConfigureAwait(False)
+							CR = JsonConvert.DeserializeObject(Of R)(ReplyString)
+							Exit For
+						ElseIf ReplyMessage.StatusCode <> Net.HttpStatusCode.Forbidden Then
+							CR.Success = False
+							Dim ReplyString As String = Await ReplyMessage.Content.ReadAsStringAsync.ConfigureAwait(False)
+							If String.IsNullOrEmpty(ReplyString) Then
+								CR.ErrorContext = New ErrorContext("Http Error " & ReplyMessage.StatusCode & " - " & ReplyMessage.StatusCode.ToString, "", "") With {.AdditionalInformation = ReplyMessage.RequestMessage.ToString, .MethodName = Path}
+							Else
+								Dim MyError = JsonConvert.DeserializeObject(ReplyString)
+								CR.ErrorContext = New ErrorContext(JsonConvert.SerializeObject(MyError, Formatting.Indented), "", "") With {.MethodName = Path}
+							End If
+							Exit For
+						End If
+					End Using
+				End Using
+			Catch ex As Exception
+				CR.SetFatalError(Api, ex, Api, Path)
+				Exit For
+			End Try
+		Next
+		Return CR
+	End Function
+
 #End Region
 
 

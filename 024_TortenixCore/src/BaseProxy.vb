@@ -35,6 +35,54 @@ Partial Public MustInherit Class BaseProxy
     End Sub
 
 
+    ''' <summary>
+    ''' Checks that the service can be reached before a request is sent. A failed check comes
+    ''' back as an unsuccessful reply, which the callers hand on through SetNoConnection.
+    ''' </summary>
+    Protected Friend Async Function CheckConnectionAsync() As Task(Of ServerReplyContext)
+        Dim Result As New ServerReplyContext
+        If ConnectionAlwaysAvailable Then
+            Return Result
+        End If
+        If WorkOffline Then
+            LiveConnection = False
+            Result.SetError("Check Connection", "System set to work offline but attempt made to access internet", "")
+            Return Result
+        End If
+        Dim WaitCount As Integer = 0
+        Do Until InternetConnection
+            If WaitCount >= 1 Then
+                LiveConnection = False
+                Result.SetError("Check Connection", "Your network connection has dropped but attempt made to access internet", "")
+                Return Result
+            End If
+            Await Task.Delay(1000)
+            WaitCount += 1
+        Loop
+        ' Only exceptions are retried, up to five attempts in total.
+        For RetryCount = 0 To 4
+            Try
+                Using Request As New HttpRequestMessage(HttpMethod.Get, "ConnectionManager/CheckConnection")
+                    Request.Headers.Add("APIKey", GetAPIKey())
+                    If ZendevioID.HasValue Then Request.Headers.Add("ZendevioID", ZendevioID.ToString)
+                    Using Response = Await (Await GetHttpClient()).SendAsync(Request).ConfigureAwait(False)
+                        If Response.IsSuccessStatusCode Then
+                            LiveConnection = True
+                            Return Result
+                        End If
+                        LiveConnection = False
+                        Result.SetError("Check Connection", "Attempt to check connection returned status of " & CInt(Response.StatusCode), "")
+                        Return Result
+                    End Using
+                End Using
+            Catch ex As Exception
+                LiveConnection = False
+                Result.SetError("Check Connection", ex, "", "")
+            End Try
+        Next
+        Return Result
+    End Function
+
     Protected Friend Async Function GetAsync(Of T As IBaseModel)(ObjectName As String, query As String) As Task(Of ServerModelReplyContext(Of T))
 
         Dim result As New ServerModelReplyContext(Of T)

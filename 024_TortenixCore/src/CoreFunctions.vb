@@ -12,12 +12,21 @@ Public Class CoreFunctions
     Dim digits As String = "23456789"
     Dim punctuations As String = "!@#$%&*"
     For i = 0 To (PasswordLength - 1) \ 4
-      builder.Append(uppercase(System.Security.Cryptography.RandomNumberGenerator.GetInt32(uppercase.Length)))
-      builder.Append(lowercase(System.Security.Cryptography.RandomNumberGenerator.GetInt32(lowercase.Length)))
-      builder.Append(digits(System.Security.Cryptography.RandomNumberGenerator.GetInt32(digits.Length)))
-      builder.Append(punctuations(System.Security.Cryptography.RandomNumberGenerator.GetInt32(punctuations.Length)))
+      builder.Append(uppercase(GetInt32(uppercase.Length)))
+      builder.Append(lowercase(GetInt32(lowercase.Length)))
+      builder.Append(digits(GetInt32(digits.Length)))
+      builder.Append(punctuations(GetInt32(punctuations.Length)))
     Next
     Return builder.ToString().Substring(0, PasswordLength)
+  End Function
+
+  ' RandomNumberGenerator.GetInt32 is not in .NET Framework 4.8: a draw from the same generator.
+  Private Shared Function GetInt32(ToExclusive As Integer) As Integer
+    Dim Bytes(3) As Byte
+    Using Generator As System.Security.Cryptography.RandomNumberGenerator = System.Security.Cryptography.RandomNumberGenerator.Create()
+      Generator.GetBytes(Bytes)
+    End Using
+    Return CInt(BitConverter.ToUInt32(Bytes, 0) Mod CUInt(ToExclusive))
   End Function
 
   ''' <summary>

@@ -1,7 +1,7 @@
 Imports System.Runtime.Serialization
 
 Public Class GlobalSearchModel
-    Inherits Tortenix.Core.BaseModel
+    Inherits Tortenix.Xperios.Core.BaseModel
 
     ''' <summary>
     ''' Until it is set, this is ZendevioContact, the enum's zero value, even if only

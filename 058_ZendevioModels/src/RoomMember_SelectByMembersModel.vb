@@ -1,5 +1,5 @@
 Public Class RoomMember_SelectByMembersModel
-    Inherits Tortenix.Core.ListBaseModel
+    Inherits Tortenix.Xperios.Core.ListBaseModel
 
     ''' <summary>
     ''' Each instance draws a fresh random id rather than Guid.Empty.

@@ -1,5 +1,5 @@
 Public Class ZendevioFollow_SelectFollowersAndFollowingByZendevioIDModel
-    Inherits Tortenix.Core.ListBaseModel
+    Inherits Tortenix.Xperios.Core.ListBaseModel
 
     ''' <summary>
     ''' Integer, not Boolean; defaults to 0.

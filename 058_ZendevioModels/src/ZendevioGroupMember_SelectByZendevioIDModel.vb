@@ -1,5 +1,5 @@
 Public Class ZendevioGroupMember_SelectByZendevioIDModel
-    Inherits Tortenix.Core.ListBaseModel
+    Inherits Tortenix.Xperios.Core.ListBaseModel
 
     <System.Runtime.Serialization.DataMember()>
     Public Property ZendevioGroup() As Guid = Guid.NewGuid

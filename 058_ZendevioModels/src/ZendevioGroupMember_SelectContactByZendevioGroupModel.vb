@@ -1,5 +1,5 @@
 Public Class ZendevioGroupMember_SelectContactByZendevioGroupModel
-    Inherits Tortenix.Core.ListBaseModel
+    Inherits Tortenix.Xperios.Core.ListBaseModel
 
     ''' <summary>
     ''' The member id is random per instance, while the group and person ids start as Guid.Empty and

@@ -1,5 +1,5 @@
 Public Class ZendevioGroup_SelectByGroupNameModel
-    Inherits Tortenix.Core.ListBaseModel
+    Inherits Tortenix.Xperios.Core.ListBaseModel
 
     ''' <summary>
     ''' Each new instance draws a fresh random id, so a record never starts as Guid.Empty.

@@ -1,7 +1,7 @@
 Imports System.Runtime.Serialization
 
 Public Class ZendevioMailAttachmentModel
-    Inherits Tortenix.Core.BaseModel
+    Inherits Tortenix.Xperios.Core.BaseModel
 
     ''' <summary>
     ''' AttachmentID stays Guid.Empty until assigned, because nothing here generates one.

@@ -1,7 +1,7 @@
 Imports System.IO
 
 Public Class ZendevioPostMediaModel
-    Inherits Tortenix.Core.ListBaseModel
+    Inherits Tortenix.Xperios.Core.ListBaseModel
 
     <System.Runtime.Serialization.DataMember()>
     Public Property ZendevioPostMedia() As Guid = Guid.NewGuid

@@ -1,7 +1,7 @@
 Imports System.ComponentModel
 
 Public Class ZendevioPostModel
-    Inherits Tortenix.Core.ListBaseModel
+    Inherits Tortenix.Xperios.Core.ListBaseModel
 
     <System.Runtime.Serialization.DataMember()>
     Public Property ZendevioPost() As Guid = Guid.NewGuid

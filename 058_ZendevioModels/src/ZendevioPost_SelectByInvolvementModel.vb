@@ -4,7 +4,7 @@
 ''' PostOrReply and OwnedRepliesCnt fields exist only here.
 ''' </summary>
 Public Class ZendevioPost_SelectByInvolvementModel
-    Inherits Tortenix.Core.ListBaseModel
+    Inherits Tortenix.Xperios.Core.ListBaseModel
     Public Sub New()
         MyBase.New()
         ' Each new instance gets a fresh non-empty id, so an unfilled record still looks like a

@@ -3,7 +3,7 @@
 ''' involvement model but has no reply, group or PostOrReply fields.
 ''' </summary>
 Public Class ZendevioPost_SelectByParentPostModel
-    Inherits Tortenix.Core.ListBaseModel
+    Inherits Tortenix.Xperios.Core.ListBaseModel
     Public Sub New()
         MyBase.New()
         ' Each instance gets a fresh id, as in the involvement model, so an unfilled record is

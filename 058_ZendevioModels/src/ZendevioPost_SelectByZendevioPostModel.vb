@@ -4,7 +4,7 @@ Imports System.Runtime.Serialization
 ''' Selects a single ZendevioPost using ZendevioPost's primary key. Also used to check outcome of inserting and updating.
 ''' </summary>
 Public Class ZendevioPost_SelectByZendevioPostModel
-    Inherits Tortenix.Core.ListBaseModel
+    Inherits Tortenix.Xperios.Core.ListBaseModel
 
 #Region "Properties"
 

@@ -4,7 +4,7 @@ Imports System.Runtime.Serialization
 ''' Selects a summary of ZendevioPosts in a Group
 ''' </summary>
 Public Class ZendevioPost_SelectSummaryByGroupModel
-    Inherits Tortenix.Core.ListBaseModel
+    Inherits Tortenix.Xperios.Core.ListBaseModel
 
 #Region "Properties"
     ''' <summary>

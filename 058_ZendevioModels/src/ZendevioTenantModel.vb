@@ -1,7 +1,7 @@
 Imports System.Runtime.Serialization
 
 Public Class ZendevioTenantModel
-    Inherits Tortenix.Core.BaseModel
+    Inherits Tortenix.Xperios.Core.BaseModel
 
     ''' <summary>
     ''' Starts as Guid.Empty and an empty string rather than Nothing.
