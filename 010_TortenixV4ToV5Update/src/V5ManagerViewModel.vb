@@ -236,7 +236,7 @@ Public Class V5ManagerViewModel
                     Await Task.FromResult("")
             End Select
         Catch ex As Exception
-            MessageBox.Show(ex.Message, "Execute Menu Command " + Param, ex.Message)
+            MessageBox.Show(ex.Message, "Execute Menu Command " + Param)
         End Try
 
         ExecutingCommand = False

@@ -9,6 +9,9 @@ namespace Tortenix.Xperios.Client.TortenixImpressions
         Design = 1,
         HTMLDesktop = 2,
         HTMLMobile = 3,
-        Export = 4
+        Export = 4,
+        // Names the callers (TortenixImpressionsViewModel) use for the first two views.
+        Details = Dashboard,
+        HTMLEdit = Design
     }
 }

@@ -1,6 +1,4 @@
 using Tortenix.Xperios.Client.TortenixImpressions;
-using Tortenix.Xperios.Core.Classes;
-using Tortenix.Xperios.Core.Enums.Templates;
 using System.ComponentModel;
 
 namespace Tortenix.Xperios.Client.TortenixImpressions

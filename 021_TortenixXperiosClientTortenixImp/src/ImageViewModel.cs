@@ -1,5 +1,4 @@
 using Tortenix.Xperios.Client.TortenixImpressions;
-using Tortenix.Xperios.Core.Enums.Templates;
 using System.Drawing;
 
 namespace Tortenix.Xperios.Client.TortenixImpressions

@@ -1,6 +1,4 @@
-using Tortenix.Xperios.Client.Classes.TelerikDevelopment;
 using Tortenix.Xperios.Client.TortenixImpressions;
-using Tortenix.Xperios.Core.Enums.Templates;
 using System.ComponentModel;
 using System.Drawing;
 using System.Web;

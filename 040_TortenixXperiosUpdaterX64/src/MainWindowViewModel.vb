@@ -110,7 +110,7 @@ Public Class MainWindowViewModel
     Public Event UpdateComplete(ByVal sender As Object, ByVal e As EventArgs)
     Public LinkUrl As String = "www.vendor.example/support"
     Public DotNet8Installed As Boolean = False
-    Public Event RefreshImage(sender As Object, e As EventArgs)
+    Public Event RefreshImage(sender As Object, e As UpdateEventArgs)
     Private m_ShowMessage As Boolean = False
     Public Property ShowMessage As Boolean
         Get

@@ -90,7 +90,7 @@ public class SectionTypeEnumConverter : JsonConverter<Section.SectionTypeEnum>
             }
 
             // Convert the string to your enum value
-            return Enum.Parse<Section.SectionTypeEnum>(reader.GetString() ?? throw new JsonException("Expected a string but found null."), true);
+            return (Section.SectionTypeEnum)Enum.Parse(typeof(Section.SectionTypeEnum), reader.GetString() ?? throw new JsonException("Expected a string but found null."), true);
         }
         catch (Exception ex) {
             throw new JsonException("Invalid Section Type found - (" + ex.Message + ")");
