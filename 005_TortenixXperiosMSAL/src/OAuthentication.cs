@@ -38,7 +38,7 @@ namespace Tortenix.Xperios.MSAL
             set
             {
                 oAuthProvider = value;
-                if (oAuthProvider == OAuthProviderEnum.Microsoft)
+                if (oAuthProvider == OAuthProviderEnum.Microsoft365)
                 {
                     ClientId = "YOUR_AZURE_CLIENT_ID";
                     LoginAuthority = $"https://login.microsoftonline.com/";
@@ -50,10 +50,10 @@ namespace Tortenix.Xperios.MSAL
                         "Mail.Send",
                         "offline_access"
                         ];
-                    // Test modes redirect to the local listener used by the parameterless
-                    // SignInAsync; other modes redirect to the hosted callback handled by
-                    // HandleOAuthCallbackAsync.
-                    if (OAuthMode == OAuthModeEnum.TestB2B || OAuthMode== OAuthModeEnum.TestB2C)
+                    // The WPF and localhost modes redirect to the local listener used by the
+                    // parameterless SignInAsync; the web server mode redirects to the hosted
+                    // callback handled by HandleOAuthCallbackAsync.
+                    if (OAuthMode == OAuthModeEnum.WPF || OAuthMode== OAuthModeEnum.Localhost)
                     {
                         //Local
                         RedirectUri = $"http://localhost:{LocalPort}/";

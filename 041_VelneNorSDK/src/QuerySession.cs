@@ -12,7 +12,7 @@ namespace VelneNor.SDK;
 public class QuerySession(): ProxyBase(), IDisposable
 {
     private Guid organisation = Guid.Empty;
-    private Guid library = Guid.Empty;
+    private int library = 0;
     private Guid section = Guid.Empty;
     private Guid category = Guid.Empty;
     private readonly List<KeyValuePair<string, string>> ContextList = [];
@@ -21,7 +21,7 @@ public class QuerySession(): ProxyBase(), IDisposable
     /// Category defaults to an empty Guid when omitted. Library, section and category are stored
     /// but not sent by the query call below.
     /// </summary>
-    public void CreateSession(Guid ApiKey, Guid Organisation, Guid Library, Guid Section, Guid Category = new Guid())
+    public void CreateSession(Guid ApiKey, Guid Organisation, int Library, Guid Section, Guid Category = new Guid())
     {
         APIKey = ApiKey;
         organisation = Organisation;

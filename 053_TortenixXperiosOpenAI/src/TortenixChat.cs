@@ -1,5 +1,8 @@
 using Azure;
 using Azure.AI.OpenAI;
+using Azure.AI.OpenAI.Chat;
+using OpenAI.Chat;
+using System.Collections.Generic;
 using System;
 using System.Linq;
 using System.Threading.Tasks;
@@ -16,11 +19,15 @@ namespace Tortenix.Xperios.OpenAI
 
         /// <summary>
         /// The client is built as soon as the object is created, so SendPromptAsync can be called
-        /// before OpenChat, but then the options carry no deployment name.
+        /// before OpenChat, but then no deployment name is set.
         /// </summary>
-        public OpenAIClient TortenixAIClient { get; set; } = new OpenAIClient(new Uri(api_base), new AzureKeyCredential(apiKey));
+        public AzureOpenAIClient TortenixAIClient { get; set; } = new AzureOpenAIClient(new Uri(api_base), new AzureKeyCredential(apiKey));
 
-        public ChatCompletionsOptions chatCompletionsOptions { get; set; } = new ChatCompletionsOptions();
+        public ChatCompletionOptions chatCompletionsOptions { get; set; } = new ChatCompletionOptions();
+
+        public List<ChatMessage> chatMessages { get; set; } = new List<ChatMessage>();
+
+        string DeploymentName { get; set; }
 
         TemplateEnum SelectedTemplate { get; set; }
 
@@ -39,7 +46,6 @@ namespace Tortenix.Xperios.OpenAI
         {
             SelectedTemplate = Template;
 
-            string DeploymentName;
             string IndexName;
 
             if (SelectedTemplate == TemplateEnum.AdminUser)
@@ -80,18 +86,17 @@ namespace Tortenix.Xperios.OpenAI
 
             // The client is rebuilt on every OpenChat with the same endpoint and key as the
             // initial one.
-            TortenixAIClient = new OpenAIClient(new Uri(api_base), new AzureKeyCredential(apiKey));
+            TortenixAIClient = new AzureOpenAIClient(new Uri(api_base), new AzureKeyCredential(apiKey));
 
             // Replacing the options object drops every message from an earlier chat, so calling
             // OpenChat again starts a fresh conversation.
-            chatCompletionsOptions = new ChatCompletionsOptions()
+            chatMessages = new List<ChatMessage>()
             {
-                DeploymentName = DeploymentName,
-                Messages =
-                {
-                    new ChatRequestSystemMessage("Hello"),
-                },
-                MaxTokens = 2000,
+                new SystemChatMessage("Hello"),
+            };
+            chatCompletionsOptions = new ChatCompletionOptions()
+            {
+                MaxOutputTokenCount = 2000,
                 Temperature = 0,
                 FrequencyPenalty = 0,
                 PresencePenalty = 0
@@ -102,51 +107,47 @@ namespace Tortenix.Xperios.OpenAI
             // documents.
             if (IndexName != "")
             {
-                chatCompletionsOptions.AzureExtensionsOptions = new AzureChatExtensionsOptions()
+#pragma warning disable AOAI001
+                chatCompletionsOptions.AddDataSource(new AzureSearchChatDataSource()
                 {
-                    Extensions =
-                        {
-                            new AzureCognitiveSearchChatExtensionConfiguration()
-                            {
-                                SearchEndpoint = new Uri(searchEndpoint),
-                                IndexName = IndexName,
-                                Key = searchKey,
-                            }
-                        }
-                };
+                    Endpoint = new Uri(searchEndpoint),
+                    IndexName = IndexName,
+                    Authentication = DataSourceAuthentication.FromApiKey(searchKey),
+                });
+#pragma warning restore AOAI001
             }
 
             // A value outside the enum matches no case and keeps only the opening system message.
             switch (SelectedTemplate)
             {
                 case TemplateEnum.ParentPortalUser:
-                    chatCompletionsOptions.Messages.Add(new ChatRequestSystemMessage("You are Parent with children in education and use the Xperios Portal to apply for lessons, track your childs progress and communicate with the teacher"));
+                    chatMessages.Add(new SystemChatMessage("You are Parent with children in education and use the Xperios Portal to apply for lessons, track your childs progress and communicate with the teacher"));
                     break;
                 case TemplateEnum.TeacherPortalUser:
-                    chatCompletionsOptions.Messages.Add(new ChatRequestSystemMessage("You are a UK Music Teacher in the UK and use the Xperios Portal to manage your diary and the pupils you teach"));
+                    chatMessages.Add(new SystemChatMessage("You are a UK Music Teacher in the UK and use the Xperios Portal to manage your diary and the pupils you teach"));
                     break;
                 case TemplateEnum.SchoolPortalUser:
-                    chatCompletionsOptions.Messages.Add(new ChatRequestSystemMessage("You are a UK School who use the Xperios Portal to view and manage teachers and pupils"));
+                    chatMessages.Add(new SystemChatMessage("You are a UK School who use the Xperios Portal to view and manage teachers and pupils"));
                     break;
                 case TemplateEnum.AdminUser:
-                    chatCompletionsOptions.Messages.Add(new ChatRequestSystemMessage("You are a administrator who uses Xperios to manage the business"));
+                    chatMessages.Add(new SystemChatMessage("You are a administrator who uses Xperios to manage the business"));
                     break;
                 case TemplateEnum.BrochureUser:
-                    chatCompletionsOptions.Messages.Add(new ChatRequestSystemMessage("You are a person who is visiting the Xperios brochure web site and are asking questions about Xperios"));
+                    chatMessages.Add(new SystemChatMessage("You are a person who is visiting the Xperios brochure web site and are asking questions about Xperios"));
                     break;
                 case TemplateEnum.DatabaseUser:
-                    chatCompletionsOptions.Messages.Add(new ChatRequestSystemMessage("You are an SQL assistant who will generate SQL code"));
+                    chatMessages.Add(new SystemChatMessage("You are an SQL assistant who will generate SQL code"));
                     // The SQL rules are sent as user messages after the system message, so they
                     // sit in the history ahead of every question the user asks.
-                    chatCompletionsOptions.Messages.Add(new ChatRequestUserMessage("Don't provide an explanation of the sql or the document ref and restrict your answers to just the SQL Code"));
-                    chatCompletionsOptions.Messages.Add(new ChatRequestUserMessage("Don't provide document ref"));
-                    chatCompletionsOptions.Messages.Add(new ChatRequestUserMessage("I have provided you with schema from which you will create SQL statements"));
-                    chatCompletionsOptions.Messages.Add(new ChatRequestUserMessage("Only use the tables I have given you"));
-                    chatCompletionsOptions.Messages.Add(new ChatRequestUserMessage("Add the table alias to the returned columns"));
-                    chatCompletionsOptions.Messages.Add(new ChatRequestUserMessage("This is a SQL Server Database"));
+                    chatMessages.Add(new UserChatMessage("Don't provide an explanation of the sql or the document ref and restrict your answers to just the SQL Code"));
+                    chatMessages.Add(new UserChatMessage("Don't provide document ref"));
+                    chatMessages.Add(new UserChatMessage("I have provided you with schema from which you will create SQL statements"));
+                    chatMessages.Add(new UserChatMessage("Only use the tables I have given you"));
+                    chatMessages.Add(new UserChatMessage("Add the table alias to the returned columns"));
+                    chatMessages.Add(new UserChatMessage("This is a SQL Server Database"));
                     break;
                 case TemplateEnum.None:
-                    chatCompletionsOptions.Messages.Add(new ChatRequestSystemMessage("You are a UK music educator"));
+                    chatMessages.Add(new SystemChatMessage("You are a UK music educator"));
                     break;
             }
         }
@@ -157,7 +158,7 @@ namespace Tortenix.Xperios.OpenAI
         /// </summary>
         public void ClearChat()
         {
-            chatCompletionsOptions.Messages.Clear();
+            chatMessages.Clear();
         }
 
         public async Task<string> SendPromptAsync(string prompt)
@@ -169,15 +170,15 @@ namespace Tortenix.Xperios.OpenAI
                 // The prompt is appended to the shared message list and never removed, so each
                 // call resends every earlier question; replies are not added, so the model sees
                 // past questions without its past answers.
-                chatCompletionsOptions.Messages.Add(new ChatRequestUserMessage(prompt));
+                chatMessages.Add(new UserChatMessage(prompt));
 
-                var response = await TortenixAIClient.GetChatCompletionsAsync(chatCompletionsOptions);
+                var response = await TortenixAIClient.GetChatClient(DeploymentName).CompleteChatAsync(chatMessages, chatCompletionsOptions);
 
-                // With several choices their texts are joined with no separator; a choice with
-                // null content adds nothing.
-                foreach (var choice in response.Value.Choices)
+                // The reply's content parts are joined with no separator; a part with no text
+                // adds nothing.
+                foreach (var part in response.Value.Content)
                 {
-                    ChatReply += choice.Message.Content;
+                    ChatReply += part.Text;
                 }
             }
             catch (Exception ex)

@@ -184,3 +184,32 @@ namespace DorbeNor
 		public uint DeviceType;
 	};
 }
+
+namespace DorbeNor
+{
+	/// <summary>
+	/// One party that MeetmeDialout calls into a conference
+	/// </summary>
+	public struct SelvatorMeetmeDialoutEntry
+	{
+		/// <summary>
+		/// The phone number to dial
+		/// </summary>
+		public String strNumber;
+
+		/// <summary>
+		/// The name of the party
+		/// </summary>
+		public String strName;
+
+		/// <summary>
+		/// Seconds to wait for an answer
+		/// </summary>
+		public uint dwNoAnswerTimer;
+
+		/// <summary>
+		/// Seconds to wait at the menu
+		/// </summary>
+		public uint dwMenuTimer;
+	};
+}
