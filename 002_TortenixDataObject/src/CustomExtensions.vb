@@ -136,7 +136,7 @@ Public Module CustomExtensions
             End If
         Next
         Dim l As New List(Of String)
-        For Each command In commands
+        For Each command As DbCommand In commands
             For Each para As DbParameter In command.Parameters
                 Dim v As String = ""
                 Select Case para.DbType

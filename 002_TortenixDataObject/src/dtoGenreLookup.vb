@@ -12,7 +12,7 @@ Imports System.ComponentModel
     Private _GenreDsc As String
 
     <Runtime.Serialization.DataMember()>
-    Public Overrides Property ID As Guid?
+    Public Overrides Property ID As Guid? Implements ISortableLookup.RecordID
 
     <Runtime.Serialization.DataMember(), DisplayName("Genre Description")>
     Public Property RecordDsc As String Implements ISortableLookup.RecordDsc

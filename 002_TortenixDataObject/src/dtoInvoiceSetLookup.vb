@@ -8,7 +8,7 @@ Imports System.Runtime.Serialization
 
     Private _InvoiceSetDsc As String
 
-    <DataMember()> Public Overrides Property ID As Guid?
+    <DataMember()> Public Overrides Property ID As Guid? Implements ISortableLookup.RecordID
 
     ''' <summary>
     ''' The short description is serialized separately and is not part of ISortableLookup.

@@ -11,7 +11,7 @@ Public Class dtoReportLevelLookup
     ''' <summary>
     ''' Redeclared with DataMember so the identifier is part of this type's serialised contract.
     ''' </summary>
-    <DataMember> Public Overrides Property ID As Guid?
+    <DataMember> Public Overrides Property ID As Guid? Implements ISortableLookup.RecordID
 
     <DataMember> <DisplayName("Level Description")> Public Property RecordDsc As String Implements ISortableLookup.RecordDsc
     ''' <summary>

@@ -39,7 +39,7 @@ Public Class Entities
     ''' </summary>
     ''' <param name="UpdateContext">Reference data for saving the changes.</param>
     Public Function SaveChangesWithAudit(ByVal SQLConnectionString As String, _
-                                         ByVal UpdateContext As Models.UpdateContext) As Integer
+                                         ByVal UpdateContext As Tortenix.DataObject.UpdateContext) As Integer
 
         ' A new batch ID is made for each call, before the Try, so the Catch can stamp it on the
         ' error row.
@@ -189,7 +189,7 @@ Public Class Entities
 
     End Function
 
-    Public Function SaveChangesWithAudit(ByVal UpdateContext As Models.UpdateContext, _
+    Public Function SaveChangesWithAudit(ByVal UpdateContext As Tortenix.DataObject.UpdateContext, _
                                          ByVal options As System.Data.Objects.SaveOptions) As Integer
 
         Return MyBase.SaveChanges
@@ -212,7 +212,7 @@ Public Class Entities
 
     End Function
 
-    Private Sub LogChildEntities(ByVal UpdateContext As Models.UpdateContext, _
+    Private Sub LogChildEntities(ByVal UpdateContext As Tortenix.DataObject.UpdateContext, _
                                  ByVal tblAuditEntryParent As tblAuditEntry, _
                                  ByVal ParentEntity As IObjectWithChangeTracker, _
                                  ByVal tblAuditEntriesList As List(Of tblAuditEntry))
@@ -269,7 +269,7 @@ Public Class Entities
     ''' Builds one audit entry for one related entity and links it to the parent entry. An Unchanged
     ''' entity adds nothing, and no further descent happens from a child.
     ''' </summary>
-    Private Sub LogChildEntityChanges(ByVal UpdateContext As Models.UpdateContext, _
+    Private Sub LogChildEntityChanges(ByVal UpdateContext As Tortenix.DataObject.UpdateContext, _
                                       ByVal ChildEntry As ObjectStateEntry, _
                                       ByVal AuditEntryParentID As System.Guid, _
                                       ByVal tblAuditEntriesList As List(Of tblAuditEntry))
@@ -374,7 +374,7 @@ Public Class Entities
 
                 ' The SQL names the store table tblErrorLog directly. Renaming that table requires
                 ' changing this text as well as the model.
-                Using Cmd As SqlClient.SqlCommand = New SqlClient.SqlCommand("INSERT INTO [tblErrorLog]([ErrorLogID],[StackTrace],[Message],[InnerMessage],[InnerStackTrace],[LogDate],[UserID],[UpdateLogBatchID])" & _
+                Using Cmd As System.Data.SqlClient.SqlCommand = New System.Data.SqlClient.SqlCommand("INSERT INTO [tblErrorLog]([ErrorLogID],[StackTrace],[Message],[InnerMessage],[InnerStackTrace],[LogDate],[UserID],[UpdateLogBatchID])" & _
                                                                              " VALUES (@ErrorLogID,@StackTrace,@Message,@InnerMessage,@InnerStackTrace,@LogDate,@UserID,@UpdateLogBatchID)", TheSqlConnection)
 
                     Cmd.Parameters.Add(New System.Data.SqlClient.SqlParameter("@ErrorLogID", SqlDbType.UniqueIdentifier))

@@ -108,605 +108,605 @@ Namespace Models
         ' not followed. A type absent from this list is handled the same way.
         Select Case entity.GetType().Name
           Case GetType(sysdiagram).Name
-            CType(entity, sysdiagram).Traversesysdiagram(Me)
+            EntitiesExtensions.Traversesysdiagram(CType(entity, sysdiagram), Me)
           Case GetType(tblAccountType).Name
-            CType(entity, tblAccountType).TraversetblAccountType(Me)
+            EntitiesExtensions.TraversetblAccountType(CType(entity, tblAccountType), Me)
           Case GetType(tblActivity).Name
-            CType(entity, tblActivity).TraversetblActivity(Me)
+            EntitiesExtensions.TraversetblActivity(CType(entity, tblActivity), Me)
           Case GetType(tblActivityClassification).Name
-            CType(entity, tblActivityClassification).TraversetblActivityClassification(Me)
+            EntitiesExtensions.TraversetblActivityClassification(CType(entity, tblActivityClassification), Me)
           Case GetType(tblActivityGroup).Name
-            CType(entity, tblActivityGroup).TraversetblActivityGroup(Me)
+            EntitiesExtensions.TraversetblActivityGroup(CType(entity, tblActivityGroup), Me)
           Case GetType(tblActivityPlan).Name
-            CType(entity, tblActivityPlan).TraversetblActivityPlan(Me)
+            EntitiesExtensions.TraversetblActivityPlan(CType(entity, tblActivityPlan), Me)
           Case GetType(tblActivityRate).Name
-            CType(entity, tblActivityRate).TraversetblActivityRate(Me)
+            EntitiesExtensions.TraversetblActivityRate(CType(entity, tblActivityRate), Me)
           Case GetType(tblActivityRateCharge).Name
-            CType(entity, tblActivityRateCharge).TraversetblActivityRateCharge(Me)
+            EntitiesExtensions.TraversetblActivityRateCharge(CType(entity, tblActivityRateCharge), Me)
           Case GetType(tblActivityRateRule).Name
-            CType(entity, tblActivityRateRule).TraversetblActivityRateRule(Me)
+            EntitiesExtensions.TraversetblActivityRateRule(CType(entity, tblActivityRateRule), Me)
           Case GetType(tblActivityRateRuleResult).Name
-            CType(entity, tblActivityRateRuleResult).TraversetblActivityRateRuleResult(Me)
+            EntitiesExtensions.TraversetblActivityRateRuleResult(CType(entity, tblActivityRateRuleResult), Me)
           Case GetType(tblActivityType).Name
-            CType(entity, tblActivityType).TraversetblActivityType(Me)
+            EntitiesExtensions.TraversetblActivityType(CType(entity, tblActivityType), Me)
           Case GetType(tblAllocHour).Name
-            CType(entity, tblAllocHour).TraversetblAllocHour(Me)
+            EntitiesExtensions.TraversetblAllocHour(CType(entity, tblAllocHour), Me)
           Case GetType(tblArea).Name
-            CType(entity, tblArea).TraversetblArea(Me)
+            EntitiesExtensions.TraversetblArea(CType(entity, tblArea), Me)
           Case GetType(tblAssessment).Name
-            CType(entity, tblAssessment).TraversetblAssessment(Me)
+            EntitiesExtensions.TraversetblAssessment(CType(entity, tblAssessment), Me)
           Case GetType(tblAsset).Name
-            CType(entity, tblAsset).TraversetblAsset(Me)
+            EntitiesExtensions.TraversetblAsset(CType(entity, tblAsset), Me)
           Case GetType(tblAuditEntry).Name
-            CType(entity, tblAuditEntry).TraversetblAuditEntry(Me)
+            EntitiesExtensions.TraversetblAuditEntry(CType(entity, tblAuditEntry), Me)
           Case GetType(tblAuditEntryDetail).Name
-            CType(entity, tblAuditEntryDetail).TraversetblAuditEntryDetail(Me)
+            EntitiesExtensions.TraversetblAuditEntryDetail(CType(entity, tblAuditEntryDetail), Me)
           Case GetType(tblBank).Name
-            CType(entity, tblBank).TraversetblBank(Me)
+            EntitiesExtensions.TraversetblBank(CType(entity, tblBank), Me)
           Case GetType(tblBankCharge).Name
-            CType(entity, tblBankCharge).TraversetblBankCharge(Me)
+            EntitiesExtensions.TraversetblBankCharge(CType(entity, tblBankCharge), Me)
           Case GetType(tblBillingPeriod).Name
-            CType(entity, tblBillingPeriod).TraversetblBillingPeriod(Me)
+            EntitiesExtensions.TraversetblBillingPeriod(CType(entity, tblBillingPeriod), Me)
           Case GetType(tblBillingType).Name
-            CType(entity, tblBillingType).TraversetblBillingType(Me)
+            EntitiesExtensions.TraversetblBillingType(CType(entity, tblBillingType), Me)
           Case GetType(tblBusinessType).Name
-            CType(entity, tblBusinessType).TraversetblBusinessType(Me)
+            EntitiesExtensions.TraversetblBusinessType(CType(entity, tblBusinessType), Me)
           Case GetType(tblCalendarExcludeDate).Name
-            CType(entity, tblCalendarExcludeDate).TraversetblCalendarExcludeDate(Me)
+            EntitiesExtensions.TraversetblCalendarExcludeDate(CType(entity, tblCalendarExcludeDate), Me)
           Case GetType(tblCash).Name
-            CType(entity, tblCash).TraversetblCash(Me)
+            EntitiesExtensions.TraversetblCash(CType(entity, tblCash), Me)
           Case GetType(tblCashPaid).Name
-            CType(entity, tblCashPaid).TraversetblCashPaid(Me)
+            EntitiesExtensions.TraversetblCashPaid(CType(entity, tblCashPaid), Me)
           Case GetType(tblCashReceived).Name
-            CType(entity, tblCashReceived).TraversetblCashReceived(Me)
+            EntitiesExtensions.TraversetblCashReceived(CType(entity, tblCashReceived), Me)
           Case GetType(tblCentre).Name
-            CType(entity, tblCentre).TraversetblCentre(Me)
+            EntitiesExtensions.TraversetblCentre(CType(entity, tblCentre), Me)
           Case GetType(tblCheque).Name
-            CType(entity, tblCheque).TraversetblCheque(Me)
+            EntitiesExtensions.TraversetblCheque(CType(entity, tblCheque), Me)
           Case GetType(tblCLCredit).Name
-            CType(entity, tblCLCredit).TraversetblCLCredit(Me)
+            EntitiesExtensions.TraversetblCLCredit(CType(entity, tblCLCredit), Me)
           Case GetType(tblCLCreditLine).Name
-            CType(entity, tblCLCreditLine).TraversetblCLCreditLine(Me)
+            EntitiesExtensions.TraversetblCLCreditLine(CType(entity, tblCLCreditLine), Me)
           Case GetType(tblCLInvoice).Name
-            CType(entity, tblCLInvoice).TraversetblCLInvoice(Me)
+            EntitiesExtensions.TraversetblCLInvoice(CType(entity, tblCLInvoice), Me)
           Case GetType(tblCLInvoiceLine).Name
-            CType(entity, tblCLInvoiceLine).TraversetblCLInvoiceLine(Me)
+            EntitiesExtensions.TraversetblCLInvoiceLine(CType(entity, tblCLInvoiceLine), Me)
           Case GetType(tblCoachRoute).Name
-            CType(entity, tblCoachRoute).TraversetblCoachRoute(Me)
+            EntitiesExtensions.TraversetblCoachRoute(CType(entity, tblCoachRoute), Me)
           Case GetType(tblCoachRouteStop).Name
-            CType(entity, tblCoachRouteStop).TraversetblCoachRouteStop(Me)
+            EntitiesExtensions.TraversetblCoachRouteStop(CType(entity, tblCoachRouteStop), Me)
           Case GetType(tblCommittee).Name
-            CType(entity, tblCommittee).TraversetblCommittee(Me)
+            EntitiesExtensions.TraversetblCommittee(CType(entity, tblCommittee), Me)
           Case GetType(tblCommitteeMeeting).Name
-            CType(entity, tblCommitteeMeeting).TraversetblCommitteeMeeting(Me)
+            EntitiesExtensions.TraversetblCommitteeMeeting(CType(entity, tblCommitteeMeeting), Me)
           Case GetType(tblCommitteeMeetingAttendee).Name
-            CType(entity, tblCommitteeMeetingAttendee).TraversetblCommitteeMeetingAttendee(Me)
+            EntitiesExtensions.TraversetblCommitteeMeetingAttendee(CType(entity, tblCommitteeMeetingAttendee), Me)
           Case GetType(tblCommitteeMember).Name
-            CType(entity, tblCommitteeMember).TraversetblCommitteeMember(Me)
+            EntitiesExtensions.TraversetblCommitteeMember(CType(entity, tblCommitteeMember), Me)
           Case GetType(tblCommitteeMemberType).Name
-            CType(entity, tblCommitteeMemberType).TraversetblCommitteeMemberType(Me)
+            EntitiesExtensions.TraversetblCommitteeMemberType(CType(entity, tblCommitteeMemberType), Me)
           Case GetType(tblConfiguration).Name
-            CType(entity, tblConfiguration).TraversetblConfiguration(Me)
+            EntitiesExtensions.TraversetblConfiguration(CType(entity, tblConfiguration), Me)
           Case GetType(tblContact).Name
-            CType(entity, tblContact).TraversetblContact(Me)
+            EntitiesExtensions.TraversetblContact(CType(entity, tblContact), Me)
           Case GetType(tblContactActivity).Name
-            CType(entity, tblContactActivity).TraversetblContactActivity(Me)
+            EntitiesExtensions.TraversetblContactActivity(CType(entity, tblContactActivity), Me)
           Case GetType(tblContactActivityAttachment).Name
-            CType(entity, tblContactActivityAttachment).TraversetblContactActivityAttachment(Me)
+            EntitiesExtensions.TraversetblContactActivityAttachment(CType(entity, tblContactActivityAttachment), Me)
           Case GetType(tblContactActivityAttachmentImage).Name
-            CType(entity, tblContactActivityAttachmentImage).TraversetblContactActivityAttachmentImage(Me)
+            EntitiesExtensions.TraversetblContactActivityAttachmentImage(CType(entity, tblContactActivityAttachmentImage), Me)
           Case GetType(tblContactActivitySharedAttachment).Name
-            CType(entity, tblContactActivitySharedAttachment).TraversetblContactActivitySharedAttachment(Me)
+            EntitiesExtensions.TraversetblContactActivitySharedAttachment(CType(entity, tblContactActivitySharedAttachment), Me)
           Case GetType(tblContactAssociation).Name
-            CType(entity, tblContactAssociation).TraversetblContactAssociation(Me)
+            EntitiesExtensions.TraversetblContactAssociation(CType(entity, tblContactAssociation), Me)
           Case GetType(tblContactCategory).Name
-            CType(entity, tblContactCategory).TraversetblContactCategory(Me)
+            EntitiesExtensions.TraversetblContactCategory(CType(entity, tblContactCategory), Me)
           Case GetType(tblContactDocument).Name
-            CType(entity, tblContactDocument).TraversetblContactDocument(Me)
+            EntitiesExtensions.TraversetblContactDocument(CType(entity, tblContactDocument), Me)
           Case GetType(tblContactList).Name
-            CType(entity, tblContactList).TraversetblContactList(Me)
+            EntitiesExtensions.TraversetblContactList(CType(entity, tblContactList), Me)
           Case GetType(tblContactListMember).Name
-            CType(entity, tblContactListMember).TraversetblContactListMember(Me)
+            EntitiesExtensions.TraversetblContactListMember(CType(entity, tblContactListMember), Me)
           Case GetType(tblContactPublishProfile).Name
-            CType(entity, tblContactPublishProfile).TraversetblContactPublishProfile(Me)
+            EntitiesExtensions.TraversetblContactPublishProfile(CType(entity, tblContactPublishProfile), Me)
           Case GetType(tblContractRate).Name
-            CType(entity, tblContractRate).TraversetblContractRate(Me)
+            EntitiesExtensions.TraversetblContractRate(CType(entity, tblContractRate), Me)
           Case GetType(tblContractRateDetail).Name
-            CType(entity, tblContractRateDetail).TraversetblContractRateDetail(Me)
+            EntitiesExtensions.TraversetblContractRateDetail(CType(entity, tblContractRateDetail), Me)
           Case GetType(tblCourse).Name
-            CType(entity, tblCourse).TraversetblCourse(Me)
+            EntitiesExtensions.TraversetblCourse(CType(entity, tblCourse), Me)
           Case GetType(tblCourseModule).Name
-            CType(entity, tblCourseModule).TraversetblCourseModule(Me)
+            EntitiesExtensions.TraversetblCourseModule(CType(entity, tblCourseModule), Me)
           Case GetType(tblCreditor).Name
-            CType(entity, tblCreditor).TraversetblCreditor(Me)
+            EntitiesExtensions.TraversetblCreditor(CType(entity, tblCreditor), Me)
           Case GetType(tblCreditReason).Name
-            CType(entity, tblCreditReason).TraversetblCreditReason(Me)
+            EntitiesExtensions.TraversetblCreditReason(CType(entity, tblCreditReason), Me)
           Case GetType(tblCreditTransfer).Name
-            CType(entity, tblCreditTransfer).TraversetblCreditTransfer(Me)
+            EntitiesExtensions.TraversetblCreditTransfer(CType(entity, tblCreditTransfer), Me)
           Case GetType(tblCurrentUser).Name
-            CType(entity, tblCurrentUser).TraversetblCurrentUser(Me)
+            EntitiesExtensions.TraversetblCurrentUser(CType(entity, tblCurrentUser), Me)
           Case GetType(tblDebitTransfer).Name
-            CType(entity, tblDebitTransfer).TraversetblDebitTransfer(Me)
+            EntitiesExtensions.TraversetblDebitTransfer(CType(entity, tblDebitTransfer), Me)
           Case GetType(tblDebtor).Name
-            CType(entity, tblDebtor).TraversetblDebtor(Me)
+            EntitiesExtensions.TraversetblDebtor(CType(entity, tblDebtor), Me)
           Case GetType(tblDebtorBillingAdjustment).Name
-            CType(entity, tblDebtorBillingAdjustment).TraversetblDebtorBillingAdjustment(Me)
+            EntitiesExtensions.TraversetblDebtorBillingAdjustment(CType(entity, tblDebtorBillingAdjustment), Me)
           Case GetType(tblDebtorPaymentInterface).Name
-            CType(entity, tblDebtorPaymentInterface).TraversetblDebtorPaymentInterface(Me)
+            EntitiesExtensions.TraversetblDebtorPaymentInterface(CType(entity, tblDebtorPaymentInterface), Me)
           Case GetType(tblDebtorPaymentInterfaceLine).Name
-            CType(entity, tblDebtorPaymentInterfaceLine).TraversetblDebtorPaymentInterfaceLine(Me)
+            EntitiesExtensions.TraversetblDebtorPaymentInterfaceLine(CType(entity, tblDebtorPaymentInterfaceLine), Me)
           Case GetType(tblDebtorRemission).Name
-            CType(entity, tblDebtorRemission).TraversetblDebtorRemission(Me)
+            EntitiesExtensions.TraversetblDebtorRemission(CType(entity, tblDebtorRemission), Me)
           Case GetType(tblDebtorsLetter).Name
-            CType(entity, tblDebtorsLetter).TraversetblDebtorsLetter(Me)
+            EntitiesExtensions.TraversetblDebtorsLetter(CType(entity, tblDebtorsLetter), Me)
           Case GetType(tblDepartment).Name
-            CType(entity, tblDepartment).TraversetblDepartment(Me)
+            EntitiesExtensions.TraversetblDepartment(CType(entity, tblDepartment), Me)
           Case GetType(tblDiary).Name
-            CType(entity, tblDiary).TraversetblDiary(Me)
+            EntitiesExtensions.TraversetblDiary(CType(entity, tblDiary), Me)
           Case GetType(tblDiaryActivity).Name
-            CType(entity, tblDiaryActivity).TraversetblDiaryActivity(Me)
+            EntitiesExtensions.TraversetblDiaryActivity(CType(entity, tblDiaryActivity), Me)
           Case GetType(tblDiaryEvent).Name
-            CType(entity, tblDiaryEvent).TraversetblDiaryEvent(Me)
+            EntitiesExtensions.TraversetblDiaryEvent(CType(entity, tblDiaryEvent), Me)
           Case GetType(tblDiaryEventActivity).Name
-            CType(entity, tblDiaryEventActivity).TraversetblDiaryEventActivity(Me)
+            EntitiesExtensions.TraversetblDiaryEventActivity(CType(entity, tblDiaryEventActivity), Me)
           Case GetType(tblDiaryPupil).Name
-            CType(entity, tblDiaryPupil).TraversetblDiaryPupil(Me)
+            EntitiesExtensions.TraversetblDiaryPupil(CType(entity, tblDiaryPupil), Me)
           Case GetType(tblDiaryTeacher).Name
-            CType(entity, tblDiaryTeacher).TraversetblDiaryTeacher(Me)
+            EntitiesExtensions.TraversetblDiaryTeacher(CType(entity, tblDiaryTeacher), Me)
           Case GetType(tblDiaryTeacherActivity).Name
-            CType(entity, tblDiaryTeacherActivity).TraversetblDiaryTeacherActivity(Me)
+            EntitiesExtensions.TraversetblDiaryTeacherActivity(CType(entity, tblDiaryTeacherActivity), Me)
           Case GetType(tblDiaryTeacherActivityBreak).Name
-            CType(entity, tblDiaryTeacherActivityBreak).TraversetblDiaryTeacherActivityBreak(Me)
+            EntitiesExtensions.TraversetblDiaryTeacherActivityBreak(CType(entity, tblDiaryTeacherActivityBreak), Me)
           Case GetType(tblDiaryUser).Name
-            CType(entity, tblDiaryUser).TraversetblDiaryUser(Me)
+            EntitiesExtensions.TraversetblDiaryUser(CType(entity, tblDiaryUser), Me)
           Case GetType(tblDiaryVenue).Name
-            CType(entity, tblDiaryVenue).TraversetblDiaryVenue(Me)
+            EntitiesExtensions.TraversetblDiaryVenue(CType(entity, tblDiaryVenue), Me)
           Case GetType(tblDLCredit).Name
-            CType(entity, tblDLCredit).TraversetblDLCredit(Me)
+            EntitiesExtensions.TraversetblDLCredit(CType(entity, tblDLCredit), Me)
           Case GetType(tblDLCreditLine).Name
-            CType(entity, tblDLCreditLine).TraversetblDLCreditLine(Me)
+            EntitiesExtensions.TraversetblDLCreditLine(CType(entity, tblDLCreditLine), Me)
           Case GetType(tblDLCreditLineSubmission).Name
-            CType(entity, tblDLCreditLineSubmission).TraversetblDLCreditLineSubmission(Me)
+            EntitiesExtensions.TraversetblDLCreditLineSubmission(CType(entity, tblDLCreditLineSubmission), Me)
           Case GetType(tblDLCreditSubmission).Name
-            CType(entity, tblDLCreditSubmission).TraversetblDLCreditSubmission(Me)
+            EntitiesExtensions.TraversetblDLCreditSubmission(CType(entity, tblDLCreditSubmission), Me)
           Case GetType(tblDLInvoice).Name
-            CType(entity, tblDLInvoice).TraversetblDLInvoice(Me)
+            EntitiesExtensions.TraversetblDLInvoice(CType(entity, tblDLInvoice), Me)
           Case GetType(tblDLInvoiceLine).Name
-            CType(entity, tblDLInvoiceLine).TraversetblDLInvoiceLine(Me)
+            EntitiesExtensions.TraversetblDLInvoiceLine(CType(entity, tblDLInvoiceLine), Me)
           Case GetType(tblDocument).Name
-            CType(entity, tblDocument).TraversetblDocument(Me)
+            EntitiesExtensions.TraversetblDocument(CType(entity, tblDocument), Me)
           Case GetType(tblDocumentVersion).Name
-            CType(entity, tblDocumentVersion).TraversetblDocumentVersion(Me)
+            EntitiesExtensions.TraversetblDocumentVersion(CType(entity, tblDocumentVersion), Me)
           Case GetType(tblEmployee).Name
-            CType(entity, tblEmployee).TraversetblEmployee(Me)
+            EntitiesExtensions.TraversetblEmployee(CType(entity, tblEmployee), Me)
           Case GetType(tblErrorLog).Name
-            CType(entity, tblErrorLog).TraversetblErrorLog(Me)
+            EntitiesExtensions.TraversetblErrorLog(CType(entity, tblErrorLog), Me)
           Case GetType(tblEthnicGroup).Name
-            CType(entity, tblEthnicGroup).TraversetblEthnicGroup(Me)
+            EntitiesExtensions.TraversetblEthnicGroup(CType(entity, tblEthnicGroup), Me)
           Case GetType(tblEvent).Name
-            CType(entity, tblEvent).TraversetblEvent(Me)
+            EntitiesExtensions.TraversetblEvent(CType(entity, tblEvent), Me)
           Case GetType(tblEventAddOn).Name
-            CType(entity, tblEventAddOn).TraversetblEventAddOn(Me)
+            EntitiesExtensions.TraversetblEventAddOn(CType(entity, tblEventAddOn), Me)
           Case GetType(tblEventCancelReason).Name
-            CType(entity, tblEventCancelReason).TraversetblEventCancelReason(Me)
+            EntitiesExtensions.TraversetblEventCancelReason(CType(entity, tblEventCancelReason), Me)
           Case GetType(tblEventCategory).Name
-            CType(entity, tblEventCategory).TraversetblEventCategory(Me)
+            EntitiesExtensions.TraversetblEventCategory(CType(entity, tblEventCategory), Me)
           Case GetType(tblEventCategoryRelationship).Name
-            CType(entity, tblEventCategoryRelationship).TraversetblEventCategoryRelationship(Me)
+            EntitiesExtensions.TraversetblEventCategoryRelationship(CType(entity, tblEventCategoryRelationship), Me)
           Case GetType(tblEventDelegate).Name
-            CType(entity, tblEventDelegate).TraversetblEventDelegate(Me)
+            EntitiesExtensions.TraversetblEventDelegate(CType(entity, tblEventDelegate), Me)
           Case GetType(tblEventDelegateAddOn).Name
-            CType(entity, tblEventDelegateAddOn).TraversetblEventDelegateAddOn(Me)
+            EntitiesExtensions.TraversetblEventDelegateAddOn(CType(entity, tblEventDelegateAddOn), Me)
           Case GetType(tblEventGroupBooking).Name
-            CType(entity, tblEventGroupBooking).TraversetblEventGroupBooking(Me)
+            EntitiesExtensions.TraversetblEventGroupBooking(CType(entity, tblEventGroupBooking), Me)
           Case GetType(tblEventInterestSource).Name
-            CType(entity, tblEventInterestSource).TraversetblEventInterestSource(Me)
+            EntitiesExtensions.TraversetblEventInterestSource(CType(entity, tblEventInterestSource), Me)
           Case GetType(tblEventLevel).Name
-            CType(entity, tblEventLevel).TraversetblEventLevel(Me)
+            EntitiesExtensions.TraversetblEventLevel(CType(entity, tblEventLevel), Me)
           Case GetType(tblEventPeriod).Name
-            CType(entity, tblEventPeriod).TraversetblEventPeriod(Me)
+            EntitiesExtensions.TraversetblEventPeriod(CType(entity, tblEventPeriod), Me)
           Case GetType(tblEventRelatedDocument).Name
-            CType(entity, tblEventRelatedDocument).TraversetblEventRelatedDocument(Me)
+            EntitiesExtensions.TraversetblEventRelatedDocument(CType(entity, tblEventRelatedDocument), Me)
           Case GetType(tblEventSchedule).Name
-            CType(entity, tblEventSchedule).TraversetblEventSchedule(Me)
+            EntitiesExtensions.TraversetblEventSchedule(CType(entity, tblEventSchedule), Me)
           Case GetType(tblEventScheduleTeacher).Name
-            CType(entity, tblEventScheduleTeacher).TraversetblEventScheduleTeacher(Me)
+            EntitiesExtensions.TraversetblEventScheduleTeacher(CType(entity, tblEventScheduleTeacher), Me)
           Case GetType(tblEventSection).Name
-            CType(entity, tblEventSection).TraversetblEventSection(Me)
+            EntitiesExtensions.TraversetblEventSection(CType(entity, tblEventSection), Me)
           Case GetType(tblEventType).Name
-            CType(entity, tblEventType).TraversetblEventType(Me)
+            EntitiesExtensions.TraversetblEventType(CType(entity, tblEventType), Me)
           Case GetType(tblExam).Name
-            CType(entity, tblExam).TraversetblExam(Me)
+            EntitiesExtensions.TraversetblExam(CType(entity, tblExam), Me)
           Case GetType(tblExamBoard).Name
-            CType(entity, tblExamBoard).TraversetblExamBoard(Me)
+            EntitiesExtensions.TraversetblExamBoard(CType(entity, tblExamBoard), Me)
           Case GetType(tblExpense).Name
-            CType(entity, tblExpense).TraversetblExpense(Me)
+            EntitiesExtensions.TraversetblExpense(CType(entity, tblExpense), Me)
           Case GetType(tblExternalBadDebt).Name
-            CType(entity, tblExternalBadDebt).TraversetblExternalBadDebt(Me)
+            EntitiesExtensions.TraversetblExternalBadDebt(CType(entity, tblExternalBadDebt), Me)
           Case GetType(tblExternalOverdueLetter).Name
-            CType(entity, tblExternalOverdueLetter).TraversetblExternalOverdueLetter(Me)
+            EntitiesExtensions.TraversetblExternalOverdueLetter(CType(entity, tblExternalOverdueLetter), Me)
           Case GetType(tblExternalPupil).Name
-            CType(entity, tblExternalPupil).TraversetblExternalPupil(Me)
+            EntitiesExtensions.TraversetblExternalPupil(CType(entity, tblExternalPupil), Me)
           Case GetType(tblExternalSyncBatch).Name
-            CType(entity, tblExternalSyncBatch).TraversetblExternalSyncBatch(Me)
+            EntitiesExtensions.TraversetblExternalSyncBatch(CType(entity, tblExternalSyncBatch), Me)
           Case GetType(tblExternalSyncBatchItem).Name
-            CType(entity, tblExternalSyncBatchItem).TraversetblExternalSyncBatchItem(Me)
+            EntitiesExtensions.TraversetblExternalSyncBatchItem(CType(entity, tblExternalSyncBatchItem), Me)
           Case GetType(tblFaculty).Name
-            CType(entity, tblFaculty).TraversetblFaculty(Me)
+            EntitiesExtensions.TraversetblFaculty(CType(entity, tblFaculty), Me)
           Case GetType(tblFinancialPeriod).Name
-            CType(entity, tblFinancialPeriod).TraversetblFinancialPeriod(Me)
+            EntitiesExtensions.TraversetblFinancialPeriod(CType(entity, tblFinancialPeriod), Me)
           Case GetType(tblFinancialYear).Name
-            CType(entity, tblFinancialYear).TraversetblFinancialYear(Me)
+            EntitiesExtensions.TraversetblFinancialYear(CType(entity, tblFinancialYear), Me)
           Case GetType(tblFunctionLog).Name
-            CType(entity, tblFunctionLog).TraversetblFunctionLog(Me)
+            EntitiesExtensions.TraversetblFunctionLog(CType(entity, tblFunctionLog), Me)
           Case GetType(tblFunding).Name
-            CType(entity, tblFunding).TraversetblFunding(Me)
+            EntitiesExtensions.TraversetblFunding(CType(entity, tblFunding), Me)
           Case GetType(tblGenre).Name
-            CType(entity, tblGenre).TraversetblGenre(Me)
+            EntitiesExtensions.TraversetblGenre(CType(entity, tblGenre), Me)
           Case GetType(tblGovApplication).Name
-            CType(entity, tblGovApplication).TraversetblGovApplication(Me)
+            EntitiesExtensions.TraversetblGovApplication(CType(entity, tblGovApplication), Me)
           Case GetType(tblGovAppointment).Name
-            CType(entity, tblGovAppointment).TraversetblGovAppointment(Me)
+            EntitiesExtensions.TraversetblGovAppointment(CType(entity, tblGovAppointment), Me)
           Case GetType(tblGovApptPosition).Name
-            CType(entity, tblGovApptPosition).TraversetblGovApptPosition(Me)
+            EntitiesExtensions.TraversetblGovApptPosition(CType(entity, tblGovApptPosition), Me)
           Case GetType(tblGovComposition).Name
-            CType(entity, tblGovComposition).TraversetblGovComposition(Me)
+            EntitiesExtensions.TraversetblGovComposition(CType(entity, tblGovComposition), Me)
           Case GetType(tblGovDisclosureDoc).Name
-            CType(entity, tblGovDisclosureDoc).TraversetblGovDisclosureDoc(Me)
+            EntitiesExtensions.TraversetblGovDisclosureDoc(CType(entity, tblGovDisclosureDoc), Me)
           Case GetType(tblGovDisclosureDocType).Name
-            CType(entity, tblGovDisclosureDocType).TraversetblGovDisclosureDocType(Me)
+            EntitiesExtensions.TraversetblGovDisclosureDocType(CType(entity, tblGovDisclosureDocType), Me)
           Case GetType(tblGovernor).Name
-            CType(entity, tblGovernor).TraversetblGovernor(Me)
+            EntitiesExtensions.TraversetblGovernor(CType(entity, tblGovernor), Me)
           Case GetType(tblGovFinishReason).Name
-            CType(entity, tblGovFinishReason).TraversetblGovFinishReason(Me)
+            EntitiesExtensions.TraversetblGovFinishReason(CType(entity, tblGovFinishReason), Me)
           Case GetType(tblGovMeeting).Name
-            CType(entity, tblGovMeeting).TraversetblGovMeeting(Me)
+            EntitiesExtensions.TraversetblGovMeeting(CType(entity, tblGovMeeting), Me)
           Case GetType(tblGovMeetingAttendee).Name
-            CType(entity, tblGovMeetingAttendee).TraversetblGovMeetingAttendee(Me)
+            EntitiesExtensions.TraversetblGovMeetingAttendee(CType(entity, tblGovMeetingAttendee), Me)
           Case GetType(tblGovPosComposition).Name
-            CType(entity, tblGovPosComposition).TraversetblGovPosComposition(Me)
+            EntitiesExtensions.TraversetblGovPosComposition(CType(entity, tblGovPosComposition), Me)
           Case GetType(tblGovPosition).Name
-            CType(entity, tblGovPosition).TraversetblGovPosition(Me)
+            EntitiesExtensions.TraversetblGovPosition(CType(entity, tblGovPosition), Me)
           Case GetType(tblGovType).Name
-            CType(entity, tblGovType).TraversetblGovType(Me)
+            EntitiesExtensions.TraversetblGovType(CType(entity, tblGovType), Me)
           Case GetType(tblGroup).Name
-            CType(entity, tblGroup).TraversetblGroup(Me)
+            EntitiesExtensions.TraversetblGroup(CType(entity, tblGroup), Me)
           Case GetType(tblGroupMember).Name
-            CType(entity, tblGroupMember).TraversetblGroupMember(Me)
+            EntitiesExtensions.TraversetblGroupMember(CType(entity, tblGroupMember), Me)
           Case GetType(tblGroupMemberBillingPeriod).Name
-            CType(entity, tblGroupMemberBillingPeriod).TraversetblGroupMemberBillingPeriod(Me)
+            EntitiesExtensions.TraversetblGroupMemberBillingPeriod(CType(entity, tblGroupMemberBillingPeriod), Me)
           Case GetType(tblGroupWaitingList).Name
-            CType(entity, tblGroupWaitingList).TraversetblGroupWaitingList(Me)
+            EntitiesExtensions.TraversetblGroupWaitingList(CType(entity, tblGroupWaitingList), Me)
           Case GetType(tblInterestPaid).Name
-            CType(entity, tblInterestPaid).TraversetblInterestPaid(Me)
+            EntitiesExtensions.TraversetblInterestPaid(CType(entity, tblInterestPaid), Me)
           Case GetType(tblInterestReceived).Name
-            CType(entity, tblInterestReceived).TraversetblInterestReceived(Me)
+            EntitiesExtensions.TraversetblInterestReceived(CType(entity, tblInterestReceived), Me)
           Case GetType(tblInternalBilling).Name
-            CType(entity, tblInternalBilling).TraversetblInternalBilling(Me)
+            EntitiesExtensions.TraversetblInternalBilling(CType(entity, tblInternalBilling), Me)
           Case GetType(tblInternalBillingLine).Name
-            CType(entity, tblInternalBillingLine).TraversetblInternalBillingLine(Me)
+            EntitiesExtensions.TraversetblInternalBillingLine(CType(entity, tblInternalBillingLine), Me)
           Case GetType(tblInvalidLogIn).Name
-            CType(entity, tblInvalidLogIn).TraversetblInvalidLogIn(Me)
+            EntitiesExtensions.TraversetblInvalidLogIn(CType(entity, tblInvalidLogIn), Me)
           Case GetType(tblInvoiceSet).Name
-            CType(entity, tblInvoiceSet).TraversetblInvoiceSet(Me)
+            EntitiesExtensions.TraversetblInvoiceSet(CType(entity, tblInvoiceSet), Me)
           Case GetType(tblJobRole).Name
-            CType(entity, tblJobRole).TraversetblJobRole(Me)
+            EntitiesExtensions.TraversetblJobRole(CType(entity, tblJobRole), Me)
           Case GetType(tblJournal).Name
-            CType(entity, tblJournal).TraversetblJournal(Me)
+            EntitiesExtensions.TraversetblJournal(CType(entity, tblJournal), Me)
           Case GetType(tblJournalLine).Name
-            CType(entity, tblJournalLine).TraversetblJournalLine(Me)
+            EntitiesExtensions.TraversetblJournalLine(CType(entity, tblJournalLine), Me)
           Case GetType(tblLeaveReason).Name
-            CType(entity, tblLeaveReason).TraversetblLeaveReason(Me)
+            EntitiesExtensions.TraversetblLeaveReason(CType(entity, tblLeaveReason), Me)
           Case GetType(tblLedgerAllocation).Name
-            CType(entity, tblLedgerAllocation).TraversetblLedgerAllocation(Me)
+            EntitiesExtensions.TraversetblLedgerAllocation(CType(entity, tblLedgerAllocation), Me)
           Case GetType(tblLedgerCode).Name
-            CType(entity, tblLedgerCode).TraversetblLedgerCode(Me)
+            EntitiesExtensions.TraversetblLedgerCode(CType(entity, tblLedgerCode), Me)
           Case GetType(tblLiveProspectu).Name
-            CType(entity, tblLiveProspectu).TraversetblLiveProspectu(Me)
+            EntitiesExtensions.TraversetblLiveProspectu(CType(entity, tblLiveProspectu), Me)
           Case GetType(tblLiveProspectusActivity).Name
-            CType(entity, tblLiveProspectusActivity).TraversetblLiveProspectusActivity(Me)
+            EntitiesExtensions.TraversetblLiveProspectusActivity(CType(entity, tblLiveProspectusActivity), Me)
           Case GetType(tblLiveUser).Name
-            CType(entity, tblLiveUser).TraversetblLiveUser(Me)
+            EntitiesExtensions.TraversetblLiveUser(CType(entity, tblLiveUser), Me)
           Case GetType(tblLoan).Name
-            CType(entity, tblLoan).TraversetblLoan(Me)
+            EntitiesExtensions.TraversetblLoan(CType(entity, tblLoan), Me)
           Case GetType(tblLookup).Name
-            CType(entity, tblLookup).TraversetblLookup(Me)
+            EntitiesExtensions.TraversetblLookup(CType(entity, tblLookup), Me)
           Case GetType(tblMedia).Name
-            CType(entity, tblMedia).TraversetblMedia(Me)
+            EntitiesExtensions.TraversetblMedia(CType(entity, tblMedia), Me)
           Case GetType(tblMediaType).Name
-            CType(entity, tblMediaType).TraversetblMediaType(Me)
+            EntitiesExtensions.TraversetblMediaType(CType(entity, tblMediaType), Me)
           Case GetType(tblNTC).Name
-            CType(entity, tblNTC).TraversetblNTC(Me)
+            EntitiesExtensions.TraversetblNTC(CType(entity, tblNTC), Me)
           Case GetType(tblNTD).Name
-            CType(entity, tblNTD).TraversetblNTD(Me)
+            EntitiesExtensions.TraversetblNTD(CType(entity, tblNTD), Me)
           Case GetType(tblOfstedGrade).Name
-            CType(entity, tblOfstedGrade).TraversetblOfstedGrade(Me)
+            EntitiesExtensions.TraversetblOfstedGrade(CType(entity, tblOfstedGrade), Me)
           Case GetType(tblOfstedInspection).Name
-            CType(entity, tblOfstedInspection).TraversetblOfstedInspection(Me)
+            EntitiesExtensions.TraversetblOfstedInspection(CType(entity, tblOfstedInspection), Me)
           Case GetType(tblOnlineApplication).Name
-            CType(entity, tblOnlineApplication).TraversetblOnlineApplication(Me)
+            EntitiesExtensions.TraversetblOnlineApplication(CType(entity, tblOnlineApplication), Me)
           Case GetType(tblOnlineApplicationAddOn).Name
-            CType(entity, tblOnlineApplicationAddOn).TraversetblOnlineApplicationAddOn(Me)
+            EntitiesExtensions.TraversetblOnlineApplicationAddOn(CType(entity, tblOnlineApplicationAddOn), Me)
           Case GetType(tblOnlineApplicationLine).Name
-            CType(entity, tblOnlineApplicationLine).TraversetblOnlineApplicationLine(Me)
+            EntitiesExtensions.TraversetblOnlineApplicationLine(CType(entity, tblOnlineApplicationLine), Me)
           Case GetType(tblOnlineApplicationLineConsent).Name
-            CType(entity, tblOnlineApplicationLineConsent).TraversetblOnlineApplicationLineConsent(Me)
+            EntitiesExtensions.TraversetblOnlineApplicationLineConsent(CType(entity, tblOnlineApplicationLineConsent), Me)
           Case GetType(tblOnlineTuition).Name
-            CType(entity, tblOnlineTuition).TraversetblOnlineTuition(Me)
+            EntitiesExtensions.TraversetblOnlineTuition(CType(entity, tblOnlineTuition), Me)
           Case GetType(tblOnlineTuitionLine).Name
-            CType(entity, tblOnlineTuitionLine).TraversetblOnlineTuitionLine(Me)
+            EntitiesExtensions.TraversetblOnlineTuitionLine(CType(entity, tblOnlineTuitionLine), Me)
           Case GetType(tblOpportunity).Name
-            CType(entity, tblOpportunity).TraversetblOpportunity(Me)
+            EntitiesExtensions.TraversetblOpportunity(CType(entity, tblOpportunity), Me)
           Case GetType(tblOpportunityLine).Name
-            CType(entity, tblOpportunityLine).TraversetblOpportunityLine(Me)
+            EntitiesExtensions.TraversetblOpportunityLine(CType(entity, tblOpportunityLine), Me)
           Case GetType(tblParameterAccounting).Name
-            CType(entity, tblParameterAccounting).TraversetblParameterAccounting(Me)
+            EntitiesExtensions.TraversetblParameterAccounting(CType(entity, tblParameterAccounting), Me)
           Case GetType(tblParameterEducation).Name
-            CType(entity, tblParameterEducation).TraversetblParameterEducation(Me)
+            EntitiesExtensions.TraversetblParameterEducation(CType(entity, tblParameterEducation), Me)
           Case GetType(tblParameterEvent).Name
-            CType(entity, tblParameterEvent).TraversetblParameterEvent(Me)
+            EntitiesExtensions.TraversetblParameterEvent(CType(entity, tblParameterEvent), Me)
           Case GetType(tblParameterFinance).Name
-            CType(entity, tblParameterFinance).TraversetblParameterFinance(Me)
+            EntitiesExtensions.TraversetblParameterFinance(CType(entity, tblParameterFinance), Me)
           Case GetType(tblParameterPortal).Name
-            CType(entity, tblParameterPortal).TraversetblParameterPortal(Me)
+            EntitiesExtensions.TraversetblParameterPortal(CType(entity, tblParameterPortal), Me)
           Case GetType(tblParent).Name
-            CType(entity, tblParent).TraversetblParent(Me)
+            EntitiesExtensions.TraversetblParent(CType(entity, tblParent), Me)
           Case GetType(tblPayScale).Name
-            CType(entity, tblPayScale).TraversetblPayScale(Me)
+            EntitiesExtensions.TraversetblPayScale(CType(entity, tblPayScale), Me)
           Case GetType(tblPayScalePoint).Name
-            CType(entity, tblPayScalePoint).TraversetblPayScalePoint(Me)
+            EntitiesExtensions.TraversetblPayScalePoint(CType(entity, tblPayScalePoint), Me)
           Case GetType(tblPayslip).Name
-            CType(entity, tblPayslip).TraversetblPayslip(Me)
+            EntitiesExtensions.TraversetblPayslip(CType(entity, tblPayslip), Me)
           Case GetType(tblPayslipLine).Name
-            CType(entity, tblPayslipLine).TraversetblPayslipLine(Me)
+            EntitiesExtensions.TraversetblPayslipLine(CType(entity, tblPayslipLine), Me)
           Case GetType(tblPayslipSubLine).Name
-            CType(entity, tblPayslipSubLine).TraversetblPayslipSubLine(Me)
+            EntitiesExtensions.TraversetblPayslipSubLine(CType(entity, tblPayslipSubLine), Me)
           Case GetType(tblProduct).Name
-            CType(entity, tblProduct).TraversetblProduct(Me)
+            EntitiesExtensions.TraversetblProduct(CType(entity, tblProduct), Me)
           Case GetType(tblProductGroup).Name
-            CType(entity, tblProductGroup).TraversetblProductGroup(Me)
+            EntitiesExtensions.TraversetblProductGroup(CType(entity, tblProductGroup), Me)
           Case GetType(tblProspectu).Name
-            CType(entity, tblProspectu).TraversetblProspectu(Me)
+            EntitiesExtensions.TraversetblProspectu(CType(entity, tblProspectu), Me)
           Case GetType(tblProvision).Name
-            CType(entity, tblProvision).TraversetblProvision(Me)
+            EntitiesExtensions.TraversetblProvision(CType(entity, tblProvision), Me)
           Case GetType(tblProvisionPeriod).Name
-            CType(entity, tblProvisionPeriod).TraversetblProvisionPeriod(Me)
+            EntitiesExtensions.TraversetblProvisionPeriod(CType(entity, tblProvisionPeriod), Me)
           Case GetType(tblProvisionType).Name
-            CType(entity, tblProvisionType).TraversetblProvisionType(Me)
+            EntitiesExtensions.TraversetblProvisionType(CType(entity, tblProvisionType), Me)
           Case GetType(tblPublishError).Name
-            CType(entity, tblPublishError).TraversetblPublishError(Me)
+            EntitiesExtensions.TraversetblPublishError(CType(entity, tblPublishError), Me)
           Case GetType(tblPupil).Name
-            CType(entity, tblPupil).TraversetblPupil(Me)
+            EntitiesExtensions.TraversetblPupil(CType(entity, tblPupil), Me)
           Case GetType(tblPupilApplication).Name
-            CType(entity, tblPupilApplication).TraversetblPupilApplication(Me)
+            EntitiesExtensions.TraversetblPupilApplication(CType(entity, tblPupilApplication), Me)
           Case GetType(tblPupilAttendance).Name
-            CType(entity, tblPupilAttendance).TraversetblPupilAttendance(Me)
+            EntitiesExtensions.TraversetblPupilAttendance(CType(entity, tblPupilAttendance), Me)
           Case GetType(tblPupilBillingPeriod).Name
-            CType(entity, tblPupilBillingPeriod).TraversetblPupilBillingPeriod(Me)
+            EntitiesExtensions.TraversetblPupilBillingPeriod(CType(entity, tblPupilBillingPeriod), Me)
           Case GetType(tblPupilCourseTuition).Name
-            CType(entity, tblPupilCourseTuition).TraversetblPupilCourseTuition(Me)
+            EntitiesExtensions.TraversetblPupilCourseTuition(CType(entity, tblPupilCourseTuition), Me)
           Case GetType(tblPupilPath).Name
-            CType(entity, tblPupilPath).TraversetblPupilPath(Me)
+            EntitiesExtensions.TraversetblPupilPath(CType(entity, tblPupilPath), Me)
           Case GetType(tblPupilProvision).Name
-            CType(entity, tblPupilProvision).TraversetblPupilProvision(Me)
+            EntitiesExtensions.TraversetblPupilProvision(CType(entity, tblPupilProvision), Me)
           Case GetType(tblPupilSchool).Name
-            CType(entity, tblPupilSchool).TraversetblPupilSchool(Me)
+            EntitiesExtensions.TraversetblPupilSchool(CType(entity, tblPupilSchool), Me)
           Case GetType(tblPupilTuition).Name
-            CType(entity, tblPupilTuition).TraversetblPupilTuition(Me)
+            EntitiesExtensions.TraversetblPupilTuition(CType(entity, tblPupilTuition), Me)
           Case GetType(tblPupilTuitionCredit).Name
-            CType(entity, tblPupilTuitionCredit).TraversetblPupilTuitionCredit(Me)
+            EntitiesExtensions.TraversetblPupilTuitionCredit(CType(entity, tblPupilTuitionCredit), Me)
           Case GetType(tblPupilTuitionDetail).Name
-            CType(entity, tblPupilTuitionDetail).TraversetblPupilTuitionDetail(Me)
+            EntitiesExtensions.TraversetblPupilTuitionDetail(CType(entity, tblPupilTuitionDetail), Me)
           Case GetType(tblPupilWaitingList).Name
-            CType(entity, tblPupilWaitingList).TraversetblPupilWaitingList(Me)
+            EntitiesExtensions.TraversetblPupilWaitingList(CType(entity, tblPupilWaitingList), Me)
           Case GetType(tblQuote).Name
-            CType(entity, tblQuote).TraversetblQuote(Me)
+            EntitiesExtensions.TraversetblQuote(CType(entity, tblQuote), Me)
           Case GetType(tblQuoteLine).Name
-            CType(entity, tblQuoteLine).TraversetblQuoteLine(Me)
+            EntitiesExtensions.TraversetblQuoteLine(CType(entity, tblQuoteLine), Me)
           Case GetType(tblRegisterKey).Name
-            CType(entity, tblRegisterKey).TraversetblRegisterKey(Me)
+            EntitiesExtensions.TraversetblRegisterKey(CType(entity, tblRegisterKey), Me)
           Case GetType(tblRelationshipType).Name
-            CType(entity, tblRelationshipType).TraversetblRelationshipType(Me)
+            EntitiesExtensions.TraversetblRelationshipType(CType(entity, tblRelationshipType), Me)
           Case GetType(tblRemission).Name
-            CType(entity, tblRemission).TraversetblRemission(Me)
+            EntitiesExtensions.TraversetblRemission(CType(entity, tblRemission), Me)
           Case GetType(tblRemissionScale).Name
-            CType(entity, tblRemissionScale).TraversetblRemissionScale(Me)
+            EntitiesExtensions.TraversetblRemissionScale(CType(entity, tblRemissionScale), Me)
           Case GetType(tblRepairer).Name
-            CType(entity, tblRepairer).TraversetblRepairer(Me)
+            EntitiesExtensions.TraversetblRepairer(CType(entity, tblRepairer), Me)
           Case GetType(tblReportComment).Name
-            CType(entity, tblReportComment).TraversetblReportComment(Me)
+            EntitiesExtensions.TraversetblReportComment(CType(entity, tblReportComment), Me)
           Case GetType(tblReportCommentCategory).Name
-            CType(entity, tblReportCommentCategory).TraversetblReportCommentCategory(Me)
+            EntitiesExtensions.TraversetblReportCommentCategory(CType(entity, tblReportCommentCategory), Me)
           Case GetType(tblReportDiscipline).Name
-            CType(entity, tblReportDiscipline).TraversetblReportDiscipline(Me)
+            EntitiesExtensions.TraversetblReportDiscipline(CType(entity, tblReportDiscipline), Me)
           Case GetType(tblReportDisciplineComment).Name
-            CType(entity, tblReportDisciplineComment).TraversetblReportDisciplineComment(Me)
+            EntitiesExtensions.TraversetblReportDisciplineComment(CType(entity, tblReportDisciplineComment), Me)
           Case GetType(tblReportDisciplineTechnique).Name
-            CType(entity, tblReportDisciplineTechnique).TraversetblReportDisciplineTechnique(Me)
+            EntitiesExtensions.TraversetblReportDisciplineTechnique(CType(entity, tblReportDisciplineTechnique), Me)
           Case GetType(tblReportLevel).Name
-            CType(entity, tblReportLevel).TraversetblReportLevel(Me)
+            EntitiesExtensions.TraversetblReportLevel(CType(entity, tblReportLevel), Me)
           Case GetType(tblReportPupilProvisionLevel).Name
-            CType(entity, tblReportPupilProvisionLevel).TraversetblReportPupilProvisionLevel(Me)
+            EntitiesExtensions.TraversetblReportPupilProvisionLevel(CType(entity, tblReportPupilProvisionLevel), Me)
           Case GetType(tblReportTechnique).Name
-            CType(entity, tblReportTechnique).TraversetblReportTechnique(Me)
+            EntitiesExtensions.TraversetblReportTechnique(CType(entity, tblReportTechnique), Me)
           Case GetType(tblReportTechniqueCategory).Name
-            CType(entity, tblReportTechniqueCategory).TraversetblReportTechniqueCategory(Me)
+            EntitiesExtensions.TraversetblReportTechniqueCategory(CType(entity, tblReportTechniqueCategory), Me)
           Case GetType(tblReportTechniqueLevel).Name
-            CType(entity, tblReportTechniqueLevel).TraversetblReportTechniqueLevel(Me)
+            EntitiesExtensions.TraversetblReportTechniqueLevel(CType(entity, tblReportTechniqueLevel), Me)
           Case GetType(tblResource).Name
-            CType(entity, tblResource).TraversetblResource(Me)
+            EntitiesExtensions.TraversetblResource(CType(entity, tblResource), Me)
           Case GetType(tblResourceApplication).Name
-            CType(entity, tblResourceApplication).TraversetblResourceApplication(Me)
+            EntitiesExtensions.TraversetblResourceApplication(CType(entity, tblResourceApplication), Me)
           Case GetType(tblResourceCategory).Name
-            CType(entity, tblResourceCategory).TraversetblResourceCategory(Me)
+            EntitiesExtensions.TraversetblResourceCategory(CType(entity, tblResourceCategory), Me)
           Case GetType(tblResourceGroup).Name
-            CType(entity, tblResourceGroup).TraversetblResourceGroup(Me)
+            EntitiesExtensions.TraversetblResourceGroup(CType(entity, tblResourceGroup), Me)
           Case GetType(tblResourceHireLoan).Name
-            CType(entity, tblResourceHireLoan).TraversetblResourceHireLoan(Me)
+            EntitiesExtensions.TraversetblResourceHireLoan(CType(entity, tblResourceHireLoan), Me)
           Case GetType(tblResourceHireLoanAssignment).Name
-            CType(entity, tblResourceHireLoanAssignment).TraversetblResourceHireLoanAssignment(Me)
+            EntitiesExtensions.TraversetblResourceHireLoanAssignment(CType(entity, tblResourceHireLoanAssignment), Me)
           Case GetType(tblResourceHireLoanBillingPeriod).Name
-            CType(entity, tblResourceHireLoanBillingPeriod).TraversetblResourceHireLoanBillingPeriod(Me)
+            EntitiesExtensions.TraversetblResourceHireLoanBillingPeriod(CType(entity, tblResourceHireLoanBillingPeriod), Me)
           Case GetType(tblResourceHireLoanRequirement).Name
-            CType(entity, tblResourceHireLoanRequirement).TraversetblResourceHireLoanRequirement(Me)
+            EntitiesExtensions.TraversetblResourceHireLoanRequirement(CType(entity, tblResourceHireLoanRequirement), Me)
           Case GetType(tblResourceLocation).Name
-            CType(entity, tblResourceLocation).TraversetblResourceLocation(Me)
+            EntitiesExtensions.TraversetblResourceLocation(CType(entity, tblResourceLocation), Me)
           Case GetType(tblResourceRepair).Name
-            CType(entity, tblResourceRepair).TraversetblResourceRepair(Me)
+            EntitiesExtensions.TraversetblResourceRepair(CType(entity, tblResourceRepair), Me)
           Case GetType(tblResourceType).Name
-            CType(entity, tblResourceType).TraversetblResourceType(Me)
+            EntitiesExtensions.TraversetblResourceType(CType(entity, tblResourceType), Me)
           Case GetType(tblReturnedReceipt).Name
-            CType(entity, tblReturnedReceipt).TraversetblReturnedReceipt(Me)
+            EntitiesExtensions.TraversetblReturnedReceipt(CType(entity, tblReturnedReceipt), Me)
           Case GetType(tblSchedule).Name
-            CType(entity, tblSchedule).TraversetblSchedule(Me)
+            EntitiesExtensions.TraversetblSchedule(CType(entity, tblSchedule), Me)
           Case GetType(tblSchool).Name
-            CType(entity, tblSchool).TraversetblSchool(Me)
+            EntitiesExtensions.TraversetblSchool(CType(entity, tblSchool), Me)
           Case GetType(tblSchoolBilling).Name
-            CType(entity, tblSchoolBilling).TraversetblSchoolBilling(Me)
+            EntitiesExtensions.TraversetblSchoolBilling(CType(entity, tblSchoolBilling), Me)
           Case GetType(tblSchoolType).Name
-            CType(entity, tblSchoolType).TraversetblSchoolType(Me)
+            EntitiesExtensions.TraversetblSchoolType(CType(entity, tblSchoolType), Me)
           Case GetType(tblShare).Name
-            CType(entity, tblShare).TraversetblShare(Me)
+            EntitiesExtensions.TraversetblShare(CType(entity, tblShare), Me)
           Case GetType(tblSMSLog).Name
-            CType(entity, tblSMSLog).TraversetblSMSLog(Me)
+            EntitiesExtensions.TraversetblSMSLog(CType(entity, tblSMSLog), Me)
           Case GetType(tblSMSReply).Name
-            CType(entity, tblSMSReply).TraversetblSMSReply(Me)
+            EntitiesExtensions.TraversetblSMSReply(CType(entity, tblSMSReply), Me)
           Case GetType(tblSponsor).Name
-            CType(entity, tblSponsor).TraversetblSponsor(Me)
+            EntitiesExtensions.TraversetblSponsor(CType(entity, tblSponsor), Me)
           Case GetType(tblSubject).Name
-            CType(entity, tblSubject).TraversetblSubject(Me)
+            EntitiesExtensions.TraversetblSubject(CType(entity, tblSubject), Me)
           Case GetType(tblSubscription).Name
-            CType(entity, tblSubscription).TraversetblSubscription(Me)
+            EntitiesExtensions.TraversetblSubscription(CType(entity, tblSubscription), Me)
           Case GetType(tblSubscriptionApplication).Name
-            CType(entity, tblSubscriptionApplication).TraversetblSubscriptionApplication(Me)
+            EntitiesExtensions.TraversetblSubscriptionApplication(CType(entity, tblSubscriptionApplication), Me)
           Case GetType(tblSubscriptionMember).Name
-            CType(entity, tblSubscriptionMember).TraversetblSubscriptionMember(Me)
+            EntitiesExtensions.TraversetblSubscriptionMember(CType(entity, tblSubscriptionMember), Me)
           Case GetType(tblSubscriptionMemberBillingPeriod).Name
-            CType(entity, tblSubscriptionMemberBillingPeriod).TraversetblSubscriptionMemberBillingPeriod(Me)
+            EntitiesExtensions.TraversetblSubscriptionMemberBillingPeriod(CType(entity, tblSubscriptionMemberBillingPeriod), Me)
           Case GetType(tblSubsidy).Name
-            CType(entity, tblSubsidy).TraversetblSubsidy(Me)
+            EntitiesExtensions.TraversetblSubsidy(CType(entity, tblSubsidy), Me)
           Case GetType(tblSummon).Name
-            CType(entity, tblSummon).TraversetblSummon(Me)
+            EntitiesExtensions.TraversetblSummon(CType(entity, tblSummon), Me)
           Case GetType(tblTaskResult).Name
-            CType(entity, tblTaskResult).TraversetblTaskResult(Me)
+            EntitiesExtensions.TraversetblTaskResult(CType(entity, tblTaskResult), Me)
           Case GetType(tblTeacher).Name
-            CType(entity, tblTeacher).TraversetblTeacher(Me)
+            EntitiesExtensions.TraversetblTeacher(CType(entity, tblTeacher), Me)
           Case GetType(tblTeacherActivity).Name
-            CType(entity, tblTeacherActivity).TraversetblTeacherActivity(Me)
+            EntitiesExtensions.TraversetblTeacherActivity(CType(entity, tblTeacherActivity), Me)
           Case GetType(tblTeacherContract).Name
-            CType(entity, tblTeacherContract).TraversetblTeacherContract(Me)
+            EntitiesExtensions.TraversetblTeacherContract(CType(entity, tblTeacherContract), Me)
           Case GetType(tblTeacherContractLineDetail).Name
-            CType(entity, tblTeacherContractLineDetail).TraversetblTeacherContractLineDetail(Me)
+            EntitiesExtensions.TraversetblTeacherContractLineDetail(CType(entity, tblTeacherContractLineDetail), Me)
           Case GetType(tblTeacherContractYear).Name
-            CType(entity, tblTeacherContractYear).TraversetblTeacherContractYear(Me)
+            EntitiesExtensions.TraversetblTeacherContractYear(CType(entity, tblTeacherContractYear), Me)
           Case GetType(tblTeacherContractYearAllowance).Name
-            CType(entity, tblTeacherContractYearAllowance).TraversetblTeacherContractYearAllowance(Me)
+            EntitiesExtensions.TraversetblTeacherContractYearAllowance(CType(entity, tblTeacherContractYearAllowance), Me)
           Case GetType(tblTeacherFTE).Name
-            CType(entity, tblTeacherFTE).TraversetblTeacherFTE(Me)
+            EntitiesExtensions.TraversetblTeacherFTE(CType(entity, tblTeacherFTE), Me)
           Case GetType(tblTeacherPayClaim).Name
-            CType(entity, tblTeacherPayClaim).TraversetblTeacherPayClaim(Me)
+            EntitiesExtensions.TraversetblTeacherPayClaim(CType(entity, tblTeacherPayClaim), Me)
           Case GetType(tblTeacherPayment).Name
-            CType(entity, tblTeacherPayment).TraversetblTeacherPayment(Me)
+            EntitiesExtensions.TraversetblTeacherPayment(CType(entity, tblTeacherPayment), Me)
           Case GetType(tblTeacherPayScale).Name
-            CType(entity, tblTeacherPayScale).TraversetblTeacherPayScale(Me)
+            EntitiesExtensions.TraversetblTeacherPayScale(CType(entity, tblTeacherPayScale), Me)
           Case GetType(tblTeacherQualification).Name
-            CType(entity, tblTeacherQualification).TraversetblTeacherQualification(Me)
+            EntitiesExtensions.TraversetblTeacherQualification(CType(entity, tblTeacherQualification), Me)
           Case GetType(tblTransType).Name
-            CType(entity, tblTransType).TraversetblTransType(Me)
+            EntitiesExtensions.TraversetblTransType(CType(entity, tblTransType), Me)
           Case GetType(tblUpdateLogBatch).Name
-            CType(entity, tblUpdateLogBatch).TraversetblUpdateLogBatch(Me)
+            EntitiesExtensions.TraversetblUpdateLogBatch(CType(entity, tblUpdateLogBatch), Me)
           Case GetType(tblUpdateLogBatchItem).Name
-            CType(entity, tblUpdateLogBatchItem).TraversetblUpdateLogBatchItem(Me)
+            EntitiesExtensions.TraversetblUpdateLogBatchItem(CType(entity, tblUpdateLogBatchItem), Me)
           Case GetType(tblUser).Name
-            CType(entity, tblUser).TraversetblUser(Me)
+            EntitiesExtensions.TraversetblUser(CType(entity, tblUser), Me)
           Case GetType(tblUserDataBit).Name
-            CType(entity, tblUserDataBit).TraversetblUserDataBit(Me)
+            EntitiesExtensions.TraversetblUserDataBit(CType(entity, tblUserDataBit), Me)
           Case GetType(tblUserDataInt).Name
-            CType(entity, tblUserDataInt).TraversetblUserDataInt(Me)
+            EntitiesExtensions.TraversetblUserDataInt(CType(entity, tblUserDataInt), Me)
           Case GetType(tblUserDataReal).Name
-            CType(entity, tblUserDataReal).TraversetblUserDataReal(Me)
+            EntitiesExtensions.TraversetblUserDataReal(CType(entity, tblUserDataReal), Me)
           Case GetType(tblUserDataSmallDateTime).Name
-            CType(entity, tblUserDataSmallDateTime).TraversetblUserDataSmallDateTime(Me)
+            EntitiesExtensions.TraversetblUserDataSmallDateTime(CType(entity, tblUserDataSmallDateTime), Me)
           Case GetType(tblUserDataText).Name
-            CType(entity, tblUserDataText).TraversetblUserDataText(Me)
+            EntitiesExtensions.TraversetblUserDataText(CType(entity, tblUserDataText), Me)
           Case GetType(tblUserDataValueList).Name
-            CType(entity, tblUserDataValueList).TraversetblUserDataValueList(Me)
+            EntitiesExtensions.TraversetblUserDataValueList(CType(entity, tblUserDataValueList), Me)
           Case GetType(tblUserField).Name
-            CType(entity, tblUserField).TraversetblUserField(Me)
+            EntitiesExtensions.TraversetblUserField(CType(entity, tblUserField), Me)
           Case GetType(tblUserFieldValueListItem).Name
-            CType(entity, tblUserFieldValueListItem).TraversetblUserFieldValueListItem(Me)
+            EntitiesExtensions.TraversetblUserFieldValueListItem(CType(entity, tblUserFieldValueListItem), Me)
           Case GetType(tblUserGroup).Name
-            CType(entity, tblUserGroup).TraversetblUserGroup(Me)
+            EntitiesExtensions.TraversetblUserGroup(CType(entity, tblUserGroup), Me)
           Case GetType(tblUserGroupRight).Name
-            CType(entity, tblUserGroupRight).TraversetblUserGroupRight(Me)
+            EntitiesExtensions.TraversetblUserGroupRight(CType(entity, tblUserGroupRight), Me)
           Case GetType(tblUserRight).Name
-            CType(entity, tblUserRight).TraversetblUserRight(Me)
+            EntitiesExtensions.TraversetblUserRight(CType(entity, tblUserRight), Me)
           Case GetType(tblUserTab).Name
-            CType(entity, tblUserTab).TraversetblUserTab(Me)
+            EntitiesExtensions.TraversetblUserTab(CType(entity, tblUserTab), Me)
           Case GetType(tblVATCode).Name
-            CType(entity, tblVATCode).TraversetblVATCode(Me)
+            EntitiesExtensions.TraversetblVATCode(CType(entity, tblVATCode), Me)
           Case GetType(tblVenueRoom).Name
-            CType(entity, tblVenueRoom).TraversetblVenueRoom(Me)
+            EntitiesExtensions.TraversetblVenueRoom(CType(entity, tblVenueRoom), Me)
           ' View types are dispatched the same way as tables. Each is collected once, and its own
           ' Traverse method decides which links are followed from it.
           Case GetType(vw_DebtorsLedger).Name
-            CType(entity, vw_DebtorsLedger).Traversevw_DebtorsLedger(Me)
+            EntitiesExtensions.Traversevw_DebtorsLedger(CType(entity, vw_DebtorsLedger), Me)
           Case GetType(vwActivityPlan).Name
-            CType(entity, vwActivityPlan).TraversevwActivityPlan(Me)
+            EntitiesExtensions.TraversevwActivityPlan(CType(entity, vwActivityPlan), Me)
           Case GetType(vwAllBillingPeriod).Name
-            CType(entity, vwAllBillingPeriod).TraversevwAllBillingPeriod(Me)
+            EntitiesExtensions.TraversevwAllBillingPeriod(CType(entity, vwAllBillingPeriod), Me)
           Case GetType(vwCentre).Name
-            CType(entity, vwCentre).TraversevwCentre(Me)
+            EntitiesExtensions.TraversevwCentre(CType(entity, vwCentre), Me)
           Case GetType(vwContactListMember).Name
-            CType(entity, vwContactListMember).TraversevwContactListMember(Me)
+            EntitiesExtensions.TraversevwContactListMember(CType(entity, vwContactListMember), Me)
           Case GetType(vwDebtor).Name
-            CType(entity, vwDebtor).TraversevwDebtor(Me)
+            EntitiesExtensions.TraversevwDebtor(CType(entity, vwDebtor), Me)
           Case GetType(vwGovApptPosition).Name
-            CType(entity, vwGovApptPosition).TraversevwGovApptPosition(Me)
+            EntitiesExtensions.TraversevwGovApptPosition(CType(entity, vwGovApptPosition), Me)
           Case GetType(vwGovernor).Name
-            CType(entity, vwGovernor).TraversevwGovernor(Me)
+            EntitiesExtensions.TraversevwGovernor(CType(entity, vwGovernor), Me)
           Case GetType(vwGovernorAppointment).Name
-            CType(entity, vwGovernorAppointment).TraversevwGovernorAppointment(Me)
+            EntitiesExtensions.TraversevwGovernorAppointment(CType(entity, vwGovernorAppointment), Me)
           Case GetType(vwGroup).Name
-            CType(entity, vwGroup).TraversevwGroup(Me)
+            EntitiesExtensions.TraversevwGroup(CType(entity, vwGroup), Me)
           Case GetType(vwLesson).Name
-            CType(entity, vwLesson).TraversevwLesson(Me)
+            EntitiesExtensions.TraversevwLesson(CType(entity, vwLesson), Me)
           Case GetType(vwMainContact).Name
-            CType(entity, vwMainContact).TraversevwMainContact(Me)
+            EntitiesExtensions.TraversevwMainContact(CType(entity, vwMainContact), Me)
           Case GetType(vwNote).Name
-            CType(entity, vwNote).TraversevwNote(Me)
+            EntitiesExtensions.TraversevwNote(CType(entity, vwNote), Me)
           Case GetType(vwOpportunity).Name
-            CType(entity, vwOpportunity).TraversevwOpportunity(Me)
+            EntitiesExtensions.TraversevwOpportunity(CType(entity, vwOpportunity), Me)
           Case GetType(vwPupil).Name
-            CType(entity, vwPupil).TraversevwPupil(Me)
+            EntitiesExtensions.TraversevwPupil(CType(entity, vwPupil), Me)
           Case GetType(vwPupilEvent).Name
-            CType(entity, vwPupilEvent).TraversevwPupilEvent(Me)
+            EntitiesExtensions.TraversevwPupilEvent(CType(entity, vwPupilEvent), Me)
           Case GetType(vwPupilGroupMembership).Name
-            CType(entity, vwPupilGroupMembership).TraversevwPupilGroupMembership(Me)
+            EntitiesExtensions.TraversevwPupilGroupMembership(CType(entity, vwPupilGroupMembership), Me)
           Case GetType(vwPupilLesson).Name
-            CType(entity, vwPupilLesson).TraversevwPupilLesson(Me)
+            EntitiesExtensions.TraversevwPupilLesson(CType(entity, vwPupilLesson), Me)
           Case GetType(vwPupilNote).Name
-            CType(entity, vwPupilNote).TraversevwPupilNote(Me)
+            EntitiesExtensions.TraversevwPupilNote(CType(entity, vwPupilNote), Me)
           Case GetType(vwPupilResourceHireLoan).Name
-            CType(entity, vwPupilResourceHireLoan).TraversevwPupilResourceHireLoan(Me)
+            EntitiesExtensions.TraversevwPupilResourceHireLoan(CType(entity, vwPupilResourceHireLoan), Me)
           Case GetType(vwPupilSubscription).Name
-            CType(entity, vwPupilSubscription).TraversevwPupilSubscription(Me)
+            EntitiesExtensions.TraversevwPupilSubscription(CType(entity, vwPupilSubscription), Me)
           Case GetType(vwPupilWaitingList).Name
-            CType(entity, vwPupilWaitingList).TraversevwPupilWaitingList(Me)
+            EntitiesExtensions.TraversevwPupilWaitingList(CType(entity, vwPupilWaitingList), Me)
           Case GetType(vwResource).Name
-            CType(entity, vwResource).TraversevwResource(Me)
+            EntitiesExtensions.TraversevwResource(CType(entity, vwResource), Me)
           Case GetType(vwResourceHireLoan).Name
-            CType(entity, vwResourceHireLoan).TraversevwResourceHireLoan(Me)
+            EntitiesExtensions.TraversevwResourceHireLoan(CType(entity, vwResourceHireLoan), Me)
           Case GetType(vwSchool).Name
-            CType(entity, vwSchool).TraversevwSchool(Me)
+            EntitiesExtensions.TraversevwSchool(CType(entity, vwSchool), Me)
           Case GetType(vwSession).Name
-            CType(entity, vwSession).TraversevwSession(Me)
+            EntitiesExtensions.TraversevwSession(CType(entity, vwSession), Me)
           Case GetType(vwTeacher).Name
-            CType(entity, vwTeacher).TraversevwTeacher(Me)
+            EntitiesExtensions.TraversevwTeacher(CType(entity, vwTeacher), Me)
           Case GetType(vwTeacherSession).Name
-            CType(entity, vwTeacherSession).TraversevwTeacherSession(Me)
+            EntitiesExtensions.TraversevwTeacherSession(CType(entity, vwTeacherSession), Me)
           Case GetType(vwUser).Name
-            CType(entity, vwUser).TraversevwUser(Me)
+            EntitiesExtensions.TraversevwUser(CType(entity, vwUser), Me)
         End Select
       End If
     End Sub

@@ -30,11 +30,11 @@ Namespace Models
             Me.ContactID = Nothing
         End Sub
 
-        Public Function EntityKey() As Guid Implements Tortenix.Manager.DataObject.IObjectWithChangeTracker.EntityKey
+        Public Function EntityKey() As Guid Implements IObjectWithChangeTracker.EntityKey
             Return _calendarExcludeDate
         End Function
 
-        Public Function GetRecordKey() As String Implements Tortenix.Manager.DataObject.IObjectWithChangeTracker.GetRecordKey
+        Public Function GetRecordKey() As String Implements IObjectWithChangeTracker.GetRecordKey
             Return "Calendar Exclude Date"
         End Function
 
@@ -42,7 +42,7 @@ Namespace Models
         ''' A new list is built on each call, so callers may change it. Neither the key nor the
         ''' navigation properties are in it.
         ''' </summary>
-        Public Function GetDataboundProperties() As List(Of String) Implements Tortenix.Manager.DataObject.IObjectWithChangeTracker.GetDataboundProperties
+        Public Function GetDataboundProperties() As List(Of String) Implements IObjectWithChangeTracker.GetDataboundProperties
             Dim Ret As New List(Of String)
 
             Ret.Add("ContactID")
@@ -58,7 +58,7 @@ Namespace Models
         ''' Names match regardless of case, through ToLower. An unknown name returns Nothing, and a
         ''' Nothing argument throws NullReferenceException.
         ''' </summary>
-        Public Function GetParentEntityType(ForeignKeyPropertyName As String) As System.Type Implements Tortenix.Manager.DataObject.IObjectWithChangeTracker.GetParentEntityType
+        Public Function GetParentEntityType(ForeignKeyPropertyName As String) As System.Type Implements IObjectWithChangeTracker.GetParentEntityType
             Select Case ForeignKeyPropertyName.ToLower()
                 Case "provisiontype"
                     Return GetType(tblProvisionType)
@@ -70,7 +70,7 @@ Namespace Models
 
         End Function
 
-        Public Function PluralEntityName() As String Implements Tortenix.Manager.DataObject.IObjectWithChangeTracker.PluralEntityName
+        Public Function PluralEntityName() As String Implements IObjectWithChangeTracker.PluralEntityName
             Return "tblCalendarExcludeDates"
         End Function
 
@@ -78,7 +78,7 @@ Namespace Models
         ''' This always returns False. Entity.GetType throws when Entity is Nothing, so a Nothing
         ''' argument fails instead of returning False.
         ''' </summary>
-        Public Function AddEntityToCollection(Entity As Tortenix.Manager.DataObject.IObjectWithChangeTracker) As Boolean Implements Tortenix.Manager.DataObject.IObjectWithChangeTracker.AddEntityToCollection
+        Public Function AddEntityToCollection(Entity As IObjectWithChangeTracker) As Boolean Implements IObjectWithChangeTracker.AddEntityToCollection
             Dim ChildClass As Type = Entity.GetType
 
             Return False
@@ -87,7 +87,7 @@ Namespace Models
         ''' <summary>
         ''' This always returns False, and a Nothing argument throws at Entity.GetType.
         ''' </summary>
-        Public Function RemoveEntityFromCollection(Entity As Tortenix.Manager.DataObject.IObjectWithChangeTracker) As Boolean Implements Tortenix.Manager.DataObject.IObjectWithChangeTracker.RemoveEntityFromCollection
+        Public Function RemoveEntityFromCollection(Entity As IObjectWithChangeTracker) As Boolean Implements IObjectWithChangeTracker.RemoveEntityFromCollection
             Dim ChildClass As Type = Entity.GetType
 
             Return False

@@ -39,18 +39,18 @@ Namespace Models
             Me.Narrative = ""
         End Sub
 
-        Public Function EntityKey() As Guid Implements Tortenix.Manager.DataObject.IObjectWithChangeTracker.EntityKey
+        Public Function EntityKey() As Guid Implements IObjectWithChangeTracker.EntityKey
             Return _transID
         End Function
 
-        Public Function GetRecordKey() As String Implements Tortenix.Manager.DataObject.IObjectWithChangeTracker.GetRecordKey
+        Public Function GetRecordKey() As String Implements IObjectWithChangeTracker.GetRecordKey
             Return "Cash Paid"
         End Function
 
         ''' <summary>
         ''' A new list is built on each call. TransID and the navigation properties are left out.
         ''' </summary>
-        Public Function GetDataboundProperties() As List(Of String) Implements Tortenix.Manager.DataObject.IObjectWithChangeTracker.GetDataboundProperties
+        Public Function GetDataboundProperties() As List(Of String) Implements IObjectWithChangeTracker.GetDataboundProperties
             Dim Ret As New List(Of String)
 
             Ret.Add("TransDate")
@@ -71,7 +71,7 @@ Namespace Models
         ''' Names match regardless of case, through ToLower. AccountNo, TransDate and the other
         ''' unlisted names return Nothing, and a Nothing argument throws.
         ''' </summary>
-        Public Function GetParentEntityType(ForeignKeyPropertyName As String) As System.Type Implements Tortenix.Manager.DataObject.IObjectWithChangeTracker.GetParentEntityType
+        Public Function GetParentEntityType(ForeignKeyPropertyName As String) As System.Type Implements IObjectWithChangeTracker.GetParentEntityType
             Select Case ForeignKeyPropertyName.ToLower()
                 Case "accounttype"
                     Return GetType(tblAccountType)
@@ -87,14 +87,14 @@ Namespace Models
 
         End Function
 
-        Public Function PluralEntityName() As String Implements Tortenix.Manager.DataObject.IObjectWithChangeTracker.PluralEntityName
+        Public Function PluralEntityName() As String Implements IObjectWithChangeTracker.PluralEntityName
             Return "tblCashPaids"
         End Function
 
         ''' <summary>
         ''' This always returns False. A Nothing argument throws at Entity.GetType.
         ''' </summary>
-        Public Function AddEntityToCollection(Entity As Tortenix.Manager.DataObject.IObjectWithChangeTracker) As Boolean Implements Tortenix.Manager.DataObject.IObjectWithChangeTracker.AddEntityToCollection
+        Public Function AddEntityToCollection(Entity As IObjectWithChangeTracker) As Boolean Implements IObjectWithChangeTracker.AddEntityToCollection
             Dim ChildClass As Type = Entity.GetType
 
             Return False
@@ -103,7 +103,7 @@ Namespace Models
         ''' <summary>
         ''' This always returns False. A Nothing argument throws at Entity.GetType.
         ''' </summary>
-        Public Function RemoveEntityFromCollection(Entity As Tortenix.Manager.DataObject.IObjectWithChangeTracker) As Boolean Implements Tortenix.Manager.DataObject.IObjectWithChangeTracker.RemoveEntityFromCollection
+        Public Function RemoveEntityFromCollection(Entity As IObjectWithChangeTracker) As Boolean Implements IObjectWithChangeTracker.RemoveEntityFromCollection
             Dim ChildClass As Type = Entity.GetType
 
             Return False

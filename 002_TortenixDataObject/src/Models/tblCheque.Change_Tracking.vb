@@ -4,7 +4,7 @@ Imports Tortenix.DataObject.System.DataObject.Database
 
 Namespace Models
 Partial Public Class tblCheque
-    Implements Tortenix.DataObject.System.DataObject.Database.IObjectWithChangeTracker
+    Implements IObjectWithChangeTracker
     Implements Global.System.ComponentModel.INotifyPropertyChanged
 
     #Region "Primitive Properties"
@@ -336,19 +336,19 @@ Partial Public Class tblCheque
     Private Event PropertyChanged As PropertyChangedEventHandler Implements INotifyPropertyChanged.PropertyChanged
 
     <NonSerialized()>
-    Private _changeTracker As Tortenix.DataObject.System.DataObject.Database.ObjectChangeTracker
+    Private _changeTracker As ObjectChangeTracker
     <DataMember()>
-    Public Property ChangeTracker As Tortenix.DataObject.System.DataObject.Database.ObjectChangeTracker Implements Tortenix.DataObject.System.DataObject.Database.IObjectWithChangeTracker.ChangeTracker
+    Public Property ChangeTracker As ObjectChangeTracker Implements IObjectWithChangeTracker.ChangeTracker
         Get
             ' The tracker is created lazily, so this getter never returns Nothing. Setting Nothing
             ' only clears it until the next read creates a fresh one.
             If _changeTracker Is Nothing Then
-                _changeTracker = New Tortenix.DataObject.System.DataObject.Database.ObjectChangeTracker()
+                _changeTracker = New ObjectChangeTracker()
                 AddHandler _changeTracker.ObjectStateChanging, AddressOf HandleObjectStateChanging
             End If
             Return _changeTracker
         End Get
-        Set(value As Tortenix.DataObject.System.DataObject.Database.ObjectChangeTracker)
+        Set(value As ObjectChangeTracker)
             ' The handler is moved from the old tracker to the new one, so only the current
             ' tracker's delete clears this record's navigation properties.
             If _changeTracker IsNot Nothing Then

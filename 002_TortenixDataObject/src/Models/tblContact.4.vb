@@ -3,7 +3,7 @@ Imports System.Runtime.Serialization
 
 Namespace Models
     Partial Public Class tblContact
-        Implements Tortenix.Manager.DataObject.RecordCards.IRecordCard, IObjectWithChangeTracker, INotifyPropertyChanged
+        Implements IRecordCard, IObjectWithChangeTracker, INotifyPropertyChanged
 
         ''' <summary>
         ''' Exposed to WCF serialization as a data member. The getter never returns Nothing: the

@@ -456,7 +456,7 @@ Partial Public Class tblContact
     ''' with Or and tested with And. For example, Teacher Or Parent_Guardian gives 96. No Flags
     ''' attribute is applied, so ToString on a combined value gives a number, not a list of names.
     ''' </summary>
-    Public Enum ContactCategorys As Integer
+    Public Enum eContactCategory As Integer
         ''' <summary>
         ''' Zero sets no bit, so a test such as value And UserDefined is always zero.
         ''' HasFlag(UserDefined) is always true.
@@ -483,6 +483,19 @@ Partial Public Class tblContact
         ''' stays positive only up to bit 30.
         ''' </summary>
         Governor = 65536
+        ''' <summary>
+        ''' The names the contact's category properties test, one for one with the values above.
+        ''' </summary>
+        UserContact = User
+        ParentGuardian = Parent_Guardian
+        isPupil = Pupil
+        isEmployee = Employee
+        isBank = Bank
+        isNTD = NTD
+        isNTC = NTC
+        isRepairer = Repairer
+        isGroup = Group
+        isGovernor = Governor
     End Enum
 
 End Class

@@ -39,7 +39,7 @@ Public Class tblCreditor
         ' Creditor, so both keys agree.
         Me.tblContact = New tblContact()
         Me.tblContact.ContactID = Me.Creditor
-        Me.tblContact.ContactCategory = EnumContactType.Creditor
+        Me.tblContact.ContactCategory = Models.tblContact.eContactCategory.Creditor
         Me.CreditLimit = 0
     End Sub
 

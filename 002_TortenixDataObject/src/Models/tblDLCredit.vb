@@ -92,7 +92,7 @@ Namespace Models
             Return "tblDLCredits"
         End Function
 
-        Public Function AddEntityToCollection(Entity As Tortenix.DataObject.IObjectWithChangeTracker) As Boolean Implements IObjectWithChangeTracker.AddEntityToCollection
+        Public Function AddEntityToCollection(Entity As IObjectWithChangeTracker) As Boolean Implements IObjectWithChangeTracker.AddEntityToCollection
             ' Cases compare the exact runtime type, so a type derived from either child class
             ' falls to Case Else and returns False.
             Select Case Entity.GetType()

@@ -171,7 +171,7 @@ Public Class tblDebtor
         tblContactByDebtor.ContactID = Me.Debtor
         ' New records get a contact in the Pupil category. Delete removes the contact together
         ' with the debtor only while the category is still Pupil.
-        tblContactByDebtor.ContactCategory = enuContactCategories.Pupil
+        tblContactByDebtor.ContactCategory = Models.tblContact.eContactCategory.Pupil
         GATitle = ""
         GAFirstName = ""
         GALastName = ""
@@ -251,7 +251,7 @@ Public Class tblDebtor
     Public Sub Delete() Implements IRecordCard.Delete
         ' tblContactByDebtor is dereferenced without a check, so Delete requires the contact to be
         ' set.
-        If Me.tblContactByDebtor.ContactCategory = enuContactCategories.Pupil Then
+        If Me.tblContactByDebtor.ContactCategory = Models.tblContact.eContactCategory.Pupil Then
             ' The contact must be marked first. Marking this record deleted moves its tracker to
             ' Deleted, which runs ClearNavigationProperties and sets tblContactByDebtor to
             ' Nothing. After that the contact could no longer be reached from here.

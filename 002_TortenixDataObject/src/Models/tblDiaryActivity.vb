@@ -19,7 +19,7 @@ Namespace Models
     <Serializable>
     Public Class tblDiaryActivity
         Implements INotifyPropertyChanged
-        Implements DataObject.IObjectWithChangeTracker
+        Implements IObjectWithChangeTracker
 
 #Region "Primitive Properties"
 
@@ -666,7 +666,7 @@ Namespace Models
             Return False
         End Function
 
-        Public Function Clone() As DataObject.IObjectWithChangeTracker Implements DataObject.IObjectWithChangeTracker.Clone
+        Public Function Clone() As IObjectWithChangeTracker Implements IObjectWithChangeTracker.Clone
             ' Clone makes a deep copy through the data contract, so the linked diary, task result,
             ' pupils and teachers are copied too, with shared references kept. The copy comes back
             ' with tracking enabled by OnDeserializedMethod.

@@ -144,7 +144,7 @@ Namespace Models
             ' key.
             tblContact = New tblContact()
             tblContact.ContactID = Employee
-            tblContact.ContactCategory = ContactTypes.Employee
+            tblContact.ContactCategory = Models.tblContact.eContactCategory.Employee
         End Sub
 
 #Region "Primitive Properties"

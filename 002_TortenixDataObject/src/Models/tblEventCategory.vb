@@ -12,7 +12,7 @@ Namespace Models
 <Serializable(), DataContract(IsReference:=True)>
 <KnownType(GetType(tblEventCategoryRelationship))>
 Public Class tblEventCategory
-    Implements Tortenix.Manager.DataObject.IRecordCard
+    Implements IRecordCard
     Implements IObjectWithChangeTracker, INotifyPropertyChanged
 
 
@@ -258,11 +258,11 @@ Public Class tblEventCategory
         End Get
     End Property
 
-    Public Sub SetArchive(Archive As Boolean) Implements Tortenix.Manager.DataObject.IRecordCard.SetArchive
+    Public Sub SetArchive(Archive As Boolean) Implements IRecordCard.SetArchive
         Me.Archive = Archive
     End Sub
 
-    Public Function GetArchive() As Boolean Implements Tortenix.Manager.DataObject.IRecordCard.GetArchive
+    Public Function GetArchive() As Boolean Implements IRecordCard.GetArchive
         Return Archive
     End Function
 

@@ -13,7 +13,7 @@ Namespace Models
 <KnownType(GetType(tblEventDelegate))>
 <KnownType(GetType(tblOnlineApplicationLine))>
 Public Class tblEventInterestSource
-    Implements Tortenix.Manager.DataObject.IRecordCard
+    Implements IRecordCard
     Implements IObjectWithChangeTracker, INotifyPropertyChanged
 
 #Region "Primitive Properties"
@@ -320,12 +320,12 @@ Public Class tblEventInterestSource
         End Get
     End Property
 
-    Public Sub SetArchive(Archive As Boolean) Implements Tortenix.Manager.DataObject.IRecordCard.SetArchive
+    Public Sub SetArchive(Archive As Boolean) Implements IRecordCard.SetArchive
         ' Goes through the property so the old value is recorded and the state is updated.
         Me.Archive = Archive
     End Sub
 
-    Public Function GetArchive() As Boolean Implements Tortenix.Manager.DataObject.IRecordCard.GetArchive
+    Public Function GetArchive() As Boolean Implements IRecordCard.GetArchive
         Return Archive
     End Function
 

@@ -19,7 +19,7 @@ Namespace Models
 <KnownType(GetType(tblGovMeetingAttendee))>
 <KnownType(GetType(tblGovApplication))>
 Public Class tblGovernor
-	Implements Interfaces.IRecordCard, IObjectWithChangeTracker, INotifyPropertyChanged
+	Implements IRecordCard, IObjectWithChangeTracker, INotifyPropertyChanged
 #Region "Primitive Properties"
 
 	<DataMember()> _
@@ -385,7 +385,7 @@ Public Class tblGovernor
 		Disability = ""
 	End Sub
 
-	Public ReadOnly Property RecordCardDsc() As String Implements Interfaces.IRecordCard.RecordCardDsc
+	Public ReadOnly Property RecordCardDsc() As String Implements IRecordCard.RecordCardDsc
 		Get
 			' With no contact loaded the card shows an empty description.
 			If Me.tblContact Is Nothing Then
@@ -398,29 +398,29 @@ Public Class tblGovernor
 		End Get
 	End Property
 
-	Public ReadOnly Property RecordCardID() As Guid Implements Interfaces.IRecordCard.RecordCardID
+	Public ReadOnly Property RecordCardID() As Guid Implements IRecordCard.RecordCardID
 		Get
 			Return Governor
 		End Get
 	End Property
 
-	Public ReadOnly Property RecordCardIDColumnName() As String Implements Interfaces.IRecordCard.RecordCardIDColumnName
+	Public ReadOnly Property RecordCardIDColumnName() As String Implements IRecordCard.RecordCardIDColumnName
 		Get
 			Return "Governor"
 		End Get
 	End Property
 
-	Public Function GetArchive() As Boolean Implements Interfaces.IRecordCard.GetArchive
+	Public Function GetArchive() As Boolean Implements IRecordCard.GetArchive
 		Return Archive
 	End Function
 
-	Public Sub SetArchive(Archive As Boolean) Implements Interfaces.IRecordCard.SetArchive
+	Public Sub SetArchive(Archive As Boolean) Implements IRecordCard.SetArchive
 		' The flag goes through the property setter, so archiving marks the entity Modified only
 		' when the value actually changes.
 		Me.Archive = Archive
 	End Sub
 
-	Public Sub Delete() Implements Interfaces.IRecordCard.Delete
+	Public Sub Delete() Implements IRecordCard.Delete
 		If (Me.tblContact.ContactCategory Xor 65536) > 0 Then
 			Me.MarkAsDeleted()
 		Else

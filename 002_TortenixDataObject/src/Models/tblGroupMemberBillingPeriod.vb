@@ -16,7 +16,7 @@ Namespace Models
 <System.Runtime.Serialization.KnownType(GetType(tblRemission))>
 Public Class tblGroupMemberBillingPeriod
     Inherits System.Object
-    Implements Tortenix.DataObject.IObjectWithChangeTracker, System.ComponentModel.INotifyPropertyChanged
+    Implements IObjectWithChangeTracker, System.ComponentModel.INotifyPropertyChanged
 
     Public Sub New()
         GroupMemberBillingPeriod = Guid.NewGuid()
@@ -790,7 +790,7 @@ Public Class tblGroupMemberBillingPeriod
     Private _changeTracker As ObjectChangeTracker
 
     <System.Runtime.Serialization.DataMemberAttribute()>
-    Public Property ChangeTracker() As Tortenix.DataObject.ObjectChangeTracker Implements Tortenix.DataObject.IObjectWithChangeTracker.ChangeTracker
+    Public Property ChangeTracker() As ObjectChangeTracker Implements IObjectWithChangeTracker.ChangeTracker
         Get
             ' Created on first read, so the getter never returns Nothing. Setting Nothing just
             ' makes the next read create a fresh tracker.
@@ -800,7 +800,7 @@ Public Class tblGroupMemberBillingPeriod
             End If
             Return _changeTracker
         End Get
-        Set(ByVal value As Tortenix.DataObject.ObjectChangeTracker)
+        Set(ByVal value As ObjectChangeTracker)
             ' Unhook the old tracker so its state changes can no longer clear this record's
             ' navigation properties.
             If _changeTracker IsNot Nothing Then

@@ -64,7 +64,7 @@ Public Class tblLeaveReason
     End Function
 
     Public Sub Delete() Implements IRecordCard.Delete
-        MarkAsDeleted(Me)
+        ObjectWithChangeTrackerExtensions.MarkAsDeleted(Me)
     End Sub
 
     ''' <summary>

@@ -11,7 +11,7 @@ Namespace Models
     <KnownType(GetType(tblCentre))> _
     <KnownType(GetType(tblSchool))> _
     Public Class tblLiveProspectu
-        Implements Tortenix.Manager.DataObject.IRecordCard
+        Implements IRecordCard
         Implements IObjectWithChangeTracker
         Implements INotifyPropertyChanged
 
@@ -28,34 +28,34 @@ Namespace Models
         End Sub
     
     
-        Public ReadOnly Property RecordCardDsc() As String Implements Manager.DataObject.IRecordCard.RecordCardDsc
+        Public ReadOnly Property RecordCardDsc() As String Implements IRecordCard.RecordCardDsc
             Get
                 Return Me.ProspectusDsc
             End Get
     
         End Property
     
-        Public ReadOnly Property RecordCardID() As System.Guid Implements Manager.DataObject.IRecordCard.RecordCardID
+        Public ReadOnly Property RecordCardID() As System.Guid Implements IRecordCard.RecordCardID
             Get
                 Return Me.ProspectusID
             End Get
         End Property
-        Public ReadOnly Property RecordCardIDColumnName() As String Implements Manager.DataObject.IRecordCard.RecordCardIDColumnName
+        Public ReadOnly Property RecordCardIDColumnName() As String Implements IRecordCard.RecordCardIDColumnName
             Get
                 Return "Prospectus"
             End Get
         End Property
     
-        Public Sub SetArchive(Archive As Boolean) Implements Manager.DataObject.IRecordCard.SetArchive
+        Public Sub SetArchive(Archive As Boolean) Implements IRecordCard.SetArchive
             ' This goes through the Archive property, so a real change is tracked and marks the
             ' record Modified.
             Me.Archive = Archive
         End Sub
-        Public Function GetArchive() As Boolean Implements Manager.DataObject.IRecordCard.GetArchive
+        Public Function GetArchive() As Boolean Implements IRecordCard.GetArchive
             Return Archive
         End Function
     
-        Public Sub Delete() Implements Manager.DataObject.IRecordCard.Delete
+        Public Sub Delete() Implements IRecordCard.Delete
             Me.MarkAllAsDeleted()
         End Sub
     

@@ -56,7 +56,7 @@ Public Class tblLoan
     End Function
 
     Public Sub Delete() Implements IRecordCard.Delete
-        MarkAsDeleted(Me)
+        ObjectWithChangeTrackerExtensions.MarkAsDeleted(Me)
     End Sub
 
     Public Function EntityKey() As Guid Implements IRecordCard.EntityKey

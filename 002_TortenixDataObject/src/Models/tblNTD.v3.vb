@@ -7,7 +7,7 @@ Namespace Models
 <KnownType(GetType(tblContact))>
 <DataContract(IsReference:=True)>
 Public Class tblNTD
-    Implements Global.Tortenix.DataObject.Models.IRecordCard, Global.Tortenix.DataObject.Models.IObjectWithChangeTracker, Global.System.ComponentModel.INotifyPropertyChanged
+    Implements IRecordCard, Global.Tortenix.DataObject.Models.IObjectWithChangeTracker, Global.System.ComponentModel.INotifyPropertyChanged
 
 #Region "Primitive Properties"
 

@@ -13,7 +13,7 @@ Namespace Models
 <Serializable()>
 <DataContract([IsReference]:=True)>
 Public Class tblResource
-    Implements Tortenix.DataObject.Models.IRecordCard
+    Implements IRecordCard
     Implements Tortenix.DataObject.Models.IObjectWithChangeTracker
     Implements System.ComponentModel.INotifyPropertyChanged
 

@@ -66,12 +66,12 @@ Public Class tblResourceRepair
     ''' <summary>
     ''' This record has no child collections, so the call always returns False.
     ''' </summary>
-    Public Function AddEntityToCollection(Entity As Tortenix.Manager.DataObject.IObjectWithChangeTracker) As Boolean Implements IObjectWithChangeTracker.AddEntityToCollection
+    Public Function AddEntityToCollection(Entity As IObjectWithChangeTracker) As Boolean Implements IObjectWithChangeTracker.AddEntityToCollection
         Dim entityType As Type = Entity.GetType()
         
         Return False
     End Function
-    Public Function RemoveEntityFromCollection(Entity As Tortenix.Manager.DataObject.IObjectWithChangeTracker) As Boolean Implements IObjectWithChangeTracker.RemoveEntityFromCollection
+    Public Function RemoveEntityFromCollection(Entity As IObjectWithChangeTracker) As Boolean Implements IObjectWithChangeTracker.RemoveEntityFromCollection
         Dim entityType As Type = Entity.GetType()
         
         Return False
@@ -81,7 +81,7 @@ Public Class tblResourceRepair
     ''' across, so the copy has the same ResourceRepairID. Its OnDeserialized step also turns
     ''' tracking on.
     ''' </summary>
-    Public Function Clone() As Tortenix.Manager.DataObject.IObjectWithChangeTracker Implements Tortenix.Manager.DataObject.IObjectWithChangeTracker.Clone
+    Public Function Clone() As IObjectWithChangeTracker Implements IObjectWithChangeTracker.Clone
         Dim tmp__serializer As New DataContractSerializer(GetType(tblResourceRepair))
         Using tmp__ms As New IO.MemoryStream()
             tmp__serializer.WriteObject(tmp__ms, Me)
@@ -294,7 +294,7 @@ Public Class tblResourceRepair
     ''' navigation properties.
     ''' </summary>
     <DataMember>
-    Public Property ChangeTracker() As ObjectChangeTracker Implements Tortenix.Manager.DataObject.IObjectWithChangeTracker.ChangeTracker
+    Public Property ChangeTracker() As ObjectChangeTracker Implements IObjectWithChangeTracker.ChangeTracker
         Get
             If _changeTracker Is Nothing Then
                 _changeTracker = New ObjectChangeTracker()

@@ -55,12 +55,12 @@ Public Class tblReturnedReceipt
     ''' <summary>
     ''' There are no child collections, so the call always returns False.
     ''' </summary>
-    Public Function AddEntityToCollection(Entity As Tortenix.Manager.DataObject.IObjectWithChangeTracker) As Boolean Implements IObjectWithChangeTracker.AddEntityToCollection
+    Public Function AddEntityToCollection(Entity As IObjectWithChangeTracker) As Boolean Implements IObjectWithChangeTracker.AddEntityToCollection
         Dim entityType As Type = Entity.GetType()
         
         Return False
     End Function
-    Public Function RemoveEntityFromCollection(Entity As Tortenix.Manager.DataObject.IObjectWithChangeTracker) As Boolean Implements IObjectWithChangeTracker.RemoveEntityFromCollection
+    Public Function RemoveEntityFromCollection(Entity As IObjectWithChangeTracker) As Boolean Implements IObjectWithChangeTracker.RemoveEntityFromCollection
         Dim entityType As Type = Entity.GetType()
         
         Return False
@@ -69,7 +69,7 @@ Public Class tblReturnedReceipt
     ''' A serializer round trip copies the parents, the tracker and the same TransID. The copy comes
     ''' back with tracking on.
     ''' </summary>
-    Public Function Clone() As Tortenix.Manager.DataObject.IObjectWithChangeTracker Implements Tortenix.Manager.DataObject.IObjectWithChangeTracker.Clone
+    Public Function Clone() As IObjectWithChangeTracker Implements IObjectWithChangeTracker.Clone
         Dim tmp__serializer As New DataContractSerializer(GetType(tblReturnedReceipt))
         Using tmp__ms As New IO.MemoryStream()
             tmp__serializer.WriteObject(tmp__ms, Me)
@@ -255,7 +255,7 @@ Public Class tblReturnedReceipt
     ''' navigation properties.
     ''' </summary>
     <DataMember>
-    Public Property ChangeTracker() As ObjectChangeTracker Implements Tortenix.Manager.DataObject.IObjectWithChangeTracker.ChangeTracker
+    Public Property ChangeTracker() As ObjectChangeTracker Implements IObjectWithChangeTracker.ChangeTracker
         Get
             If _changeTracker Is Nothing Then
                 _changeTracker = New ObjectChangeTracker()

@@ -38,7 +38,7 @@ Namespace Models
 <DataContract(IsReference:=True)>
 <Serializable()>
 Public Class tblTeacher
-    Implements ManagerInterfaces.IRecordCard
+    Implements IRecordCard
     Implements INotifyPropertyChanged
     Implements IObjectWithChangeTracker
 
@@ -88,32 +88,32 @@ Public Class tblTeacher
     ''' drops it; reading this then throws. A Nothing name part reads as empty, so "Ann" and Nothing
     ''' give "Ann ".
     ''' </summary>
-    Public ReadOnly Property RecordCardDsc As String Implements ManagerInterfaces.IRecordCard.RecordCardDsc
+    Public ReadOnly Property RecordCardDsc As String Implements IRecordCard.RecordCardDsc
         Get
             Return Me.tblContact.FirstName & " " & Me.tblContact.LastName
         End Get
     End Property
 
-    Public ReadOnly Property RecordCardID As Guid Implements ManagerInterfaces.IRecordCard.RecordCardID
+    Public ReadOnly Property RecordCardID As Guid Implements IRecordCard.RecordCardID
         Get
             Return TeacherID
         End Get
     End Property
 
-    Public ReadOnly Property RecordCardIDColumnName As String Implements ManagerInterfaces.IRecordCard.RecordCardIDColumnName
+    Public ReadOnly Property RecordCardIDColumnName As String Implements IRecordCard.RecordCardIDColumnName
         Get
             Return "TeacherID"
         End Get
     End Property
 
-    Public Function GetArchive() As Boolean Implements ManagerInterfaces.IRecordCard.GetArchive
+    Public Function GetArchive() As Boolean Implements IRecordCard.GetArchive
         Return Archive
     End Function
 
     ''' <summary>
     ''' Goes through the Archive setter, so an actual change is tracked like any other field edit.
     ''' </summary>
-    Public Sub SetArchive(ByVal Archive As Boolean) Implements ManagerInterfaces.IRecordCard.SetArchive
+    Public Sub SetArchive(ByVal Archive As Boolean) Implements IRecordCard.SetArchive
         Me.Archive = Archive
     End Sub
 
@@ -121,7 +121,7 @@ Public Class tblTeacher
     ''' Navigation properties are cleared by HandleObjectStateChanging once the tracker reports the
     ''' Deleted state.
     ''' </summary>
-    Public Sub Delete() Implements ManagerInterfaces.IRecordCard.Delete
+    Public Sub Delete() Implements IRecordCard.Delete
         Me.MarkAsDeleted()
     End Sub
 

@@ -13,7 +13,7 @@ Namespace Models
     <DataContract(IsReference:=True)>
     <KnownType(GetType(tblTeacherContract))>
     Public Class tblTeacherContractYear
-        Implements Tortenix.Manager.DataObject.IObjectWithChangeTracker, INotifyPropertyChanged
+        Implements IObjectWithChangeTracker, INotifyPropertyChanged
 
         Private _teacherContractYear As System.Guid
         Private _teacherContract As System.Guid
@@ -96,11 +96,11 @@ Namespace Models
         ''' <summary>
         ''' The key is read from the field, so no tracker is created and no event is raised.
         ''' </summary>
-        Public Function EntityKey() As Guid Implements Manager.DataObject.IObjectWithChangeTracker.EntityKey
+        Public Function EntityKey() As Guid Implements IObjectWithChangeTracker.EntityKey
             Return Me._teacherContractYear
         End Function
 
-        Public Function GetRecordKey() As String Implements Manager.DataObject.IObjectWithChangeTracker.GetRecordKey
+        Public Function GetRecordKey() As String Implements IObjectWithChangeTracker.GetRecordKey
             Return "Teacher Contract Year"
         End Function
 
@@ -108,7 +108,7 @@ Namespace Models
         ''' The names must match the property names exactly. The key TeacherContractYear is left
         ''' out, while the foreign key TeacherContract is included.
         ''' </summary>
-        Public Function GetDataboundProperties() As List(Of String) Implements Manager.DataObject.IObjectWithChangeTracker.GetDataboundProperties
+        Public Function GetDataboundProperties() As List(Of String) Implements IObjectWithChangeTracker.GetDataboundProperties
             Dim boundFields As New List(Of String)
             boundFields.Add("TeacherContract")
             boundFields.Add("AcademicYear")
@@ -176,7 +176,7 @@ Namespace Models
         ''' Matches names regardless of case and returns Nothing for any name other than
         ''' TeacherContract. A Nothing argument throws NullReferenceException at ToLower.
         ''' </summary>
-        Public Function GetParentEntityType(ForeignKeyPropertyName As String) As Type Implements Manager.DataObject.IObjectWithChangeTracker.GetParentEntityType
+        Public Function GetParentEntityType(ForeignKeyPropertyName As String) As Type Implements IObjectWithChangeTracker.GetParentEntityType
             Select Case ForeignKeyPropertyName.ToLower()
                 Case "teachercontract"
                     Return GetType(tblTeacherContract)
@@ -187,7 +187,7 @@ Namespace Models
         ''' <summary>
         ''' The same name as the parent's collection property that fixup adds to and removes from.
         ''' </summary>
-        Public Function PluralEntityName() As String Implements Manager.DataObject.IObjectWithChangeTracker.PluralEntityName
+        Public Function PluralEntityName() As String Implements IObjectWithChangeTracker.PluralEntityName
             Return "tblTeacherContractYears"
         End Function
 
@@ -195,7 +195,7 @@ Namespace Models
         ''' This type has no child collections, so it never accepts an entity and returns False. A
         ''' Nothing argument throws at GetType.
         ''' </summary>
-        Public Function AddEntityToCollection(Entity As Manager.DataObject.IObjectWithChangeTracker) As Boolean Implements Manager.DataObject.IObjectWithChangeTracker.AddEntityToCollection
+        Public Function AddEntityToCollection(Entity As IObjectWithChangeTracker) As Boolean Implements IObjectWithChangeTracker.AddEntityToCollection
             Dim entityType As Type = Entity.GetType
             Return False
         End Function
@@ -203,7 +203,7 @@ Namespace Models
         ''' <summary>
         ''' As with adding, it returns False for any entity, and Nothing throws at GetType.
         ''' </summary>
-        Public Function RemoveEntityFromCollection(Entity As Manager.DataObject.IObjectWithChangeTracker) As Boolean Implements Manager.DataObject.IObjectWithChangeTracker.RemoveEntityFromCollection
+        Public Function RemoveEntityFromCollection(Entity As IObjectWithChangeTracker) As Boolean Implements IObjectWithChangeTracker.RemoveEntityFromCollection
             Dim entityType As Type = Entity.GetType
             Return False
         End Function
@@ -214,7 +214,7 @@ Namespace Models
         ''' tracker state and original values. With IsReference the copy also includes the parent
         ''' contract and everything reachable from it, each object once.
         ''' </summary>
-        Public Function Clone() As Manager.DataObject.IObjectWithChangeTracker Implements Manager.DataObject.IObjectWithChangeTracker.Clone
+        Public Function Clone() As IObjectWithChangeTracker Implements IObjectWithChangeTracker.Clone
             Dim serializer As New DataContractSerializer(GetType(tblTeacherContractYear))
             Using stream As New IO.MemoryStream()
                 serializer.WriteObject(stream, Me)
@@ -1166,7 +1166,7 @@ Namespace Models
         <NonSerialized()>
         Private _changeTracker As ObjectChangeTracker
         <DataMember()>
-        Public Property ChangeTracker() As ObjectChangeTracker Implements Manager.DataObject.IObjectWithChangeTracker.ChangeTracker
+        Public Property ChangeTracker() As ObjectChangeTracker Implements IObjectWithChangeTracker.ChangeTracker
             Get
                 ' Created lazily so the tracker is never Nothing when read. The getter also hooks
                 ' the state handler so a delete clears the parent link.
