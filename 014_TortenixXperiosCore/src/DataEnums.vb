@@ -89,6 +89,10 @@ Public Class DataEnums
         XperiosAccount = 0
         CustomerPrivateAccount = 1
         CustomerPublicAccount = 2
+        ' The sync database upload names the program's own account, which holds each customer's
+        ' Sync folder, Application (054) or Main (039).
+        Application = XperiosAccount
+        Main = XperiosAccount
     End Enum
 
     Public Enum BlobCreateOptionEnum

@@ -12,7 +12,7 @@ Public Interface IServerReplyContext
     ''' Takes a failed inner reply, so its error can be passed up under a new title.
     ''' </summary>
     Sub SetError(ByVal ErrorTitle As String, ByVal ServerReplyContext As ServerReplyContext, Optional ResultInformation As String = "")
-    Sub SetError(ByVal ErrorTitle As String, ByVal Ex As Exception, ByVal MethodName As String, Optional ByVal AdditionalInformation As String = "")
+    Sub SetError(ByVal ErrorTitle As String, ByVal Ex As Exception, Optional ByVal MethodName As String = "", Optional ByVal AdditionalInformation As String = "")
     Sub SetError(ByVal ErrorContext As IErrorContext, Optional ResultInformation As String = "")
     Sub SetError(ByVal ErrorTitle As String, ByVal ErrorCode As Integer, Optional ResultInformation As String = "")
     ''' <summary>

@@ -4,6 +4,8 @@
 Public Enum OAuthProviderEnum
     Zendevio
     Microsoft365
+    ' DatabaseManagerViewModel names the Microsoft 365 sign-in MS365.
+    MS365 = Microsoft365
     Gmail
     X
     Facebook

@@ -87,7 +87,7 @@ Public Class ServerReplyContext
         Me.ResultInformation = ResultInformation
     End Sub
 
-    Public Sub SetError(ByVal ErrorTitle As String, ByVal Ex As System.Exception, ByVal MethodName As String, Optional ByVal AdditionalInformation As String = "") Implements IServerReplyContext.SetError
+    Public Sub SetError(ByVal ErrorTitle As String, ByVal Ex As System.Exception, Optional ByVal MethodName As String = "", Optional ByVal AdditionalInformation As String = "") Implements IServerReplyContext.SetError
         Me.Success = False
         Me.ErrorContext = New ErrorContext(Ex, MethodName, AdditionalInformation)
         Me.ErrorContext.Title = ErrorTitle
