@@ -132,6 +132,22 @@ Public Class DataEnums
         APIClientKey = 5
         APIPassword = 6
         Ref = 7
+        ' The customer record keeps eight provider fields; CustomerModel's provider lists and the
+        ' customer view model name them after what each provider calls them.
+        PaymentProviderServiceKey = ServiceKey
+        ProviderPortalUrl = PortalURL
+        PaymentProviderClientKey = ClientKey
+        PaymentProviderPassword = Password
+        PaymentProviderAPIUrl = APIURL
+        PaymentProviderAPIClientKey = APIClientKey
+        PaymentProviderAPIPassword = APIPassword
+        PaymentProviderRef = Ref
+        InstallationId = ServiceKey
+        DisplayName = PortalURL
+        ApiUserName = ClientKey
+        SecretKey = Password
+        ReplyPass = APIURL
+        MerchantCode = Ref
     End Enum
 
 End Class

@@ -1,5 +1,5 @@
 Public Class ActivityPlanYearModel
-    Inherits Core.ListBaseModel
+    Inherits Xperios.Core.ListBaseModel
 
     Public Sub New()
         MyBase.New()

@@ -1,5 +1,5 @@
 Public Class ActivitySectionModel
-    Inherits Core.RecordCardBaseModel
+    Inherits Xperios.Core.RecordCardBaseModel
 
     Public Sub New()
         ' The base constructor runs implicitly before this line, so this value wins over any base

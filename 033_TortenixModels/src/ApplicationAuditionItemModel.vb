@@ -1,5 +1,5 @@
 Public Class ApplicationAuditionItemModel
-    Inherits Core.ListBaseModel
+    Inherits Xperios.Core.ListBaseModel
 
     Public Sub New()
         MyBase.New()

@@ -6,7 +6,7 @@ Imports System.Runtime.Serialization
 ''' until assigned.
 ''' </summary>
 Public Class ApplicationContactConsentModel
-    Inherits Tortenix.Core.ListBaseModel
+    Inherits Tortenix.Xperios.Core.ListBaseModel
 
     <DataMember> _
     Public Property ApplicationContactConsent As Guid = Guid.NewGuid()
@@ -34,7 +34,7 @@ End Class
 ''' Same shape as the application-level record, but tied to one application line.
 ''' </summary>
 Public Class ApplicationLineContactConsentModel
-    Inherits Tortenix.Core.ListBaseModel
+    Inherits Tortenix.Xperios.Core.ListBaseModel
 
     <DataMember> _
     Public Property ApplicationLineContactConsent As Guid = Guid.NewGuid()

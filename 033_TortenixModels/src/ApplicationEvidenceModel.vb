@@ -5,7 +5,7 @@ Imports System.Runtime.Serialization
 ''' String fields start as empty strings rather than Nothing.
 ''' </summary>
 Public Class ApplicationEvidenceModel
-    Inherits Tortenix.Core.ListBaseModel
+    Inherits Tortenix.Xperios.Core.ListBaseModel
 
     <DataMember> _
     Public Property [ApplicationEvidence] As Guid = Guid.NewGuid()

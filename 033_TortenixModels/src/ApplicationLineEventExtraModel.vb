@@ -2,7 +2,7 @@ Imports System.Runtime.Serialization
 
 #Region "Application Line Event Extra"
 Public Class ApplicationLineEventExtraModel
-    Inherits Tortenix.Core.ListBaseModel
+    Inherits Tortenix.Xperios.Core.ListBaseModel
 
     <DataMember> _
     Public Property [ApplicationLineEventExtra] As Guid = Guid.NewGuid()

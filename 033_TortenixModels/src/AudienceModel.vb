@@ -5,7 +5,7 @@ Imports System.Runtime.Serialization
 <DataContract>
 Public Class AudienceModel
     Inherits AudienceModelBase
-    Implements IRecordCardModel
+    Implements IRecordCardBaseModel
 
 
     Public Overrides ReadOnly Property RecordTypeDsc As String

@@ -1,7 +1,7 @@
 Imports System.Runtime.Serialization
 
 Public Class syncAuditionApplicantItemModel
-    Inherits Core.BaseModel
+    Inherits Xperios.Core.BaseModel
     <DataMember()> Public Property AuditionApplicantItem As System.Guid
     <DataMember()> Public Property AuditionApplicant As System.Guid
     <DataMember()> Public Property AuditionItem As System.Guid
@@ -26,7 +26,7 @@ End Class
 ''' class must be added to the other.
 ''' </summary>
 Public Class LKAuditionApplicantItemModel
-    Inherits Core.BaseModel
+    Inherits Xperios.Core.BaseModel
     Implements ILKRowBaseModel
     Public Property AuditionApplicantItem As System.Guid
     Public Property AuditionApplicant As System.Guid
@@ -55,7 +55,7 @@ Public Class LKAuditionApplicantItemModel
 End Class
 
 Public Class syncAuditionApplicantItemTimeSlotModel
-    Inherits Core.BaseModel
+    Inherits Xperios.Core.BaseModel
     <DataMember()> Public Property AuditionApplicantItemTimeSlot As System.Guid
     <DataMember()> Public Property AuditionItemTimeSlot As System.Guid
     <DataMember()> Public Property AuditionApplicantItem As System.Guid
@@ -64,7 +64,7 @@ End Class
 ''' This mirrors syncAuditionApplicantItemTimeSlotModel and adds Archive and ID.
 ''' </summary>
 Public Class LKAuditionApplicantItemTimeSlotModel
-    Inherits Core.BaseModel
+    Inherits Xperios.Core.BaseModel
     Implements ILKRowBaseModel
     Public Property AuditionApplicantItemTimeSlot As System.Guid
     Public Property AuditionItemTimeSlot As System.Guid

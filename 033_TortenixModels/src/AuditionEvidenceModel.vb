@@ -2,7 +2,7 @@ Imports System
 Imports System.Runtime.Serialization
 
 Public Class AuditionEvidenceModel
- Inherits Core.ListBaseModel
+ Inherits Xperios.Core.ListBaseModel
 
    Public Sub New()
      Me.AuditionEvidence = Guid.NewGuid()

@@ -2,7 +2,7 @@ Imports System.Runtime.Serialization
 Imports Newtonsoft.Json
 
 Public Class AuditionItemModel
-    Inherits Tortenix.Core.ListBaseModel
+    Inherits Tortenix.Xperios.Core.ListBaseModel
 
 #Region " Properties of AuditionItemModel "
 

@@ -4,7 +4,7 @@ Imports System.Runtime.Serialization
 ''' or test for Nothing before use.
 ''' </summary>
 Public Class CardSchedule_SelectDuePaymentsModel
-    Inherits Tortenix.Core.ListBaseModel
+    Inherits Tortenix.Xperios.Core.ListBaseModel
 
 #Region "Properties"
     <DataMember()>
@@ -59,7 +59,7 @@ End Class
 ''' a new Guid per instance while the other Guids start as Guid.Empty.
 ''' </summary>
 Public Class CardSchedule_SelectNotificationsModel
-    Inherits Tortenix.Core.ListBaseModel
+    Inherits Tortenix.Xperios.Core.ListBaseModel
 
 #Region "Properties"
     <DataMember()>

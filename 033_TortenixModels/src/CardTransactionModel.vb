@@ -1,7 +1,7 @@
 Imports System.Runtime.Serialization
 
 Public Class CardTransactionModel
-    Inherits Tortenix.Core.ListBaseModel
+    Inherits Tortenix.Xperios.Core.ListBaseModel
 
 #Region "Constructors"
 

@@ -3,7 +3,7 @@ Imports Tortenix.Core
 ''' An activity record with one item per recipient and its attachments, all tied to it by the
 ''' ContactActivity key.
 ''' </summary>
-Public Class ContactActivityModel
+Partial Public Class ContactActivityModel
     Inherits ListBaseModel
 #Region "Add Child Items"
     ''' <summary>

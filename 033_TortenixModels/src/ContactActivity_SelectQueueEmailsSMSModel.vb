@@ -4,7 +4,7 @@ Imports System.Runtime.Serialization
 ''' every other field starts empty, zero or Nothing.
 ''' </summary>
 Public Class ContactActivity_SelectQueueEmailsSMSModel
-    Inherits Tortenix.Core.ListBaseModel
+    Inherits Tortenix.Xperios.Core.ListBaseModel
 
 #Region "Properties"
     <DataMember()>

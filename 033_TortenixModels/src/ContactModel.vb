@@ -4,7 +4,7 @@ Imports System.Runtime.Serialization
 ''' Contact record card. ContactCategory is a set of bit flags, so one contact can hold several
 ''' roles at once.
 ''' </summary>
-Public Class ContactModel : Inherits Core.RecordCardBaseModel
+Public Class ContactModel : Inherits Xperios.Core.RecordCardBaseModel
   <DataMember()>
   Public Property ContactID As Guid
   <DataMember()>

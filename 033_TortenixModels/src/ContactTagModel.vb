@@ -1,6 +1,6 @@
 Imports System.Runtime.Serialization
 
-Public Class ContactTagModel : Inherits Core.RecordCardBaseModel
+Public Class ContactTagModel : Inherits Xperios.Core.RecordCardBaseModel
   <DataMember()>
   Public Property ContactTagID As Guid
   <DataMember()>

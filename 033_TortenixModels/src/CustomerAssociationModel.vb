@@ -4,7 +4,7 @@ Imports System.Runtime.Serialization
 ''' Links a customer to a Zendevio record. This is a list model, not a record card, so there are
 ''' no table or record ID overrides.
 ''' </summary>
-Public Class CustomerAssociationModel : Inherits Core.ListBaseModel
+Public Class CustomerAssociationModel : Inherits Xperios.Core.ListBaseModel
   <DataMember()>
   Public Property CustomerAssociation As Guid
   <DataMember()>

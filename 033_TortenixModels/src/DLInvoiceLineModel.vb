@@ -1,7 +1,7 @@
 Imports System.Runtime.Serialization
 
 Public Class DLInvoiceLineModel
-    Inherits Core.ListBaseModel
+    Inherits Xperios.Core.ListBaseModel
 
 #Region "Constructor"
     ''' <summary>

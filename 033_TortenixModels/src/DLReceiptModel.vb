@@ -1,7 +1,7 @@
 Imports System.Runtime.Serialization
 
 Public Class DLReceiptModel
-    Inherits Core.ListBaseModel
+    Inherits Xperios.Core.ListBaseModel
 
 #Region "Constructor"
     ''' <summary>

@@ -7,7 +7,7 @@ Imports System.Runtime.Serialization
 ''' </summary>
 Public Class DLRefundLineModel
 
-	Inherits Tortenix.Core.ListBaseModel
+	Inherits Tortenix.Xperios.Core.ListBaseModel
 
 
 	'*****************************************************************************

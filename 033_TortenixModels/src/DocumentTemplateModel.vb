@@ -4,7 +4,7 @@ Imports System.Runtime.Serialization
 
 Public Class DocumentTemplateModel
 
-	Inherits Tortenix.Core.RecordCardBaseModel
+	Inherits Tortenix.Xperios.Core.RecordCardBaseModel
 
 
 	'*****************************************************************************

@@ -7,7 +7,7 @@ Imports System.Runtime.Serialization
 ''' </summary>
 Public Class DocumentTemplateVersionModel
 
-	Inherits Tortenix.Core.ListBaseModel
+	Inherits Tortenix.Xperios.Core.ListBaseModel
 
 
 	'*****************************************************************************

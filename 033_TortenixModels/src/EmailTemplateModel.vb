@@ -4,7 +4,7 @@ Imports System.Runtime.Serialization
 
 Public Class EmailTemplateModel
 
-	Inherits Tortenix.Core.RecordCardBaseModel
+	Inherits Tortenix.Xperios.Core.RecordCardBaseModel
 
 
 	'*****************************************************************************

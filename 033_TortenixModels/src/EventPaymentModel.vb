@@ -1,5 +1,5 @@
 Public Class EventPaymentModel
-    Inherits Core.ListBaseModel
+    Inherits Xperios.Core.ListBaseModel
     ''' <summary>
     ''' The constructor sets the auto-properties' backing fields directly, so no property setter
     ''' runs. Every string starts as "" rather than Nothing, and every amount starts at 0.

@@ -1,5 +1,5 @@
 Public Class ExamBoardCentreModel
-    Inherits Core.ListBaseModel
+    Inherits Xperios.Core.ListBaseModel
     Public Sub New()
         ' Every new centre gets a fresh key. ExamBoard stays Guid.Empty until a board is set.
         _ExamBoardCentre = Guid.NewGuid()

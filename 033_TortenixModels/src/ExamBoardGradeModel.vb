@@ -1,5 +1,5 @@
 Public Class ExamBoardGradeModel
-    Inherits Core.ListBaseModel
+    Inherits Xperios.Core.ListBaseModel
     Public Sub New()
         ' Every new grade gets a fresh key. ExamBoard stays Guid.Empty until a board is set.
         _ExamBoardGrade = Guid.NewGuid()

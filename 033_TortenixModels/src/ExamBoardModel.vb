@@ -8,7 +8,7 @@ Imports System.Runtime.Serialization
 ''' Represents one exam board, along with all its grades
 ''' </summary>
 Public Class ExamBoardModel
-	Inherits Core.RecordCardBaseModel
+	Inherits Xperios.Core.RecordCardBaseModel
 
 	<DataMember()> Public Property ExamBoard As Guid
 	<DataMember()> Public Property ExamBoardName As String

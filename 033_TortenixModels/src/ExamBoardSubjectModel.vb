@@ -5,7 +5,7 @@ Option Infer Off
 Imports System.Runtime.Serialization
 
 Public Class ExamBoardSubjectModel
-	Inherits Core.ListBaseModel
+	Inherits Xperios.Core.ListBaseModel
 
 	<DataMember()> Public Property ExamBoardSubject As System.Guid
 	<DataMember()> Public Property ExamBoard As System.Guid

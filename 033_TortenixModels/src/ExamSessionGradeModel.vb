@@ -3,7 +3,7 @@ Imports System.Runtime.Serialization
 
 
 Public Class ExamSessionGradeModel
-    Inherits Tortenix.Core.ListBaseModel
+    Inherits Tortenix.Xperios.Core.ListBaseModel
 
     <DataMember>
     Public Property ExamSessionGrade As Guid

@@ -3,7 +3,7 @@ Imports System.Runtime.Serialization
 
 
 Public Class ExamSessionSubjectModel
-    Inherits Tortenix.Core.ListBaseModel
+    Inherits Tortenix.Xperios.Core.ListBaseModel
 
     <DataMember>
     Public Property ExamSessionSubject As Guid

@@ -1,7 +1,7 @@
 Imports System.Runtime.Serialization
 
 Public Class FacultyModel
-  Inherits Core.RecordCardBaseModel
+  Inherits Xperios.Core.RecordCardBaseModel
 
   <DataMember>
   Public Property Faculty As Guid

@@ -1,7 +1,7 @@
 Imports System.Runtime.Serialization
 
 Public Class FunctionLogModel
-  Inherits Core.ListBaseModel
+  Inherits Xperios.Core.ListBaseModel
 
   <DataMember>
   Public Property FunctionLogID As Guid

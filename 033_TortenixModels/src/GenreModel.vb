@@ -1,7 +1,7 @@
 Imports System.Runtime.Serialization
 
 Public Class GenreModel
-  Inherits Core.RecordCardBaseModel
+  Inherits Xperios.Core.RecordCardBaseModel
 
   <DataMember>
   Public Property Genre As Guid

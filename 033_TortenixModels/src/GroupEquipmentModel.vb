@@ -1,7 +1,7 @@
 Imports System.Runtime.Serialization
 
 Public Class GroupEquipmentModel
-  Inherits Core.ListBaseModel
+  Inherits Xperios.Core.ListBaseModel
 
   <DataMember>
   Public Property GroupEquipment As Guid

@@ -1,7 +1,7 @@
 Imports System.Runtime.Serialization
 
 Public Class GroupEquipmentOrderModel
-  Inherits Core.ListBaseModel
+  Inherits Xperios.Core.ListBaseModel
 
   <DataMember>
   Public Property GroupEquipmentOrder As Guid

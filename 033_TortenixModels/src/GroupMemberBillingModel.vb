@@ -1,7 +1,7 @@
 Imports System.Runtime.Serialization
 
 Public Class GroupMemberBillingModel
-  Inherits Core.ListBaseModel
+  Inherits Xperios.Core.ListBaseModel
 
   <DataMember>
   Public Property GroupMemberBilling As Guid

@@ -1,6 +1,6 @@
 Imports System.Runtime.Serialization
 
-Public Class HireBillingModel : Inherits Core.ListBaseModel
+Public Class HireBillingModel : Inherits Xperios.Core.ListBaseModel
 
 #Region "Properties"
 	<DataMember()>

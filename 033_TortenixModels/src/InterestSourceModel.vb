@@ -1,6 +1,6 @@
 Imports System.Runtime.Serialization
 
-Public Class InterestSourceModel : Inherits Core.RecordCardBaseModel
+Public Class InterestSourceModel : Inherits Xperios.Core.RecordCardBaseModel
 
 	''' <summary>
 	''' Defaults give each new record its own key and an empty description rather than Nothing, and

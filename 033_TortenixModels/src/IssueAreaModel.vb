@@ -1,6 +1,6 @@
 Imports System.Runtime.Serialization
 
-Public Class IssueAreaModel : Inherits Core.RecordCardBaseModel
+Public Class IssueAreaModel : Inherits Xperios.Core.RecordCardBaseModel
 
 	''' <summary>
 	''' Defaults give each new record its own key and an empty description rather than Nothing, and

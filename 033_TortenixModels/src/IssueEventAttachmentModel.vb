@@ -1,6 +1,6 @@
 Imports System.Runtime.Serialization
 
-Public Class IssueEventAttachmentModel : Inherits Core.ListBaseModel
+Public Class IssueEventAttachmentModel : Inherits Xperios.Core.ListBaseModel
 
 #Region "Properties"
 	''' <summary>

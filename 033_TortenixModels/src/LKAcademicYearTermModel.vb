@@ -3,7 +3,7 @@
 ''' DataMember marks.
 ''' </summary>
 Public Class LKAcademicYearTermModel
-    Inherits Tortenix.Core.BaseModel
+    Inherits Tortenix.Xperios.Core.BaseModel
     Implements ILKRowBaseModel
     Public Property AcademicYearTerm As System.Guid
     Public Property AcademicYearTermDsc As String

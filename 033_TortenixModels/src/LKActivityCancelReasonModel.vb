@@ -3,7 +3,7 @@
 ''' Archive flag.
 ''' </summary>
 Public Class LKActivityCancelReasonModel
-    Inherits Tortenix.Core.BaseModel
+    Inherits Tortenix.Xperios.Core.BaseModel
     Implements ILKRowBaseModel
     Public Property ActivityCancelReason As System.Guid
     Public Property ActivityCancelReasonDsc As String

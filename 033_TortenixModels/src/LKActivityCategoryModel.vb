@@ -2,7 +2,7 @@
 ''' Lookup row for a category, exposed through ILKRowBaseModel by ID and Archive.
 ''' </summary>
 Public Class LKActivityCategoryModel
-    Inherits Tortenix.Core.BaseModel
+    Inherits Tortenix.Xperios.Core.BaseModel
     Implements ILKRowBaseModel
     Public Property ActivityCategory As System.Guid
     Public Property ActivityCategoryDsc As String

@@ -2,7 +2,7 @@
 ''' Lookup row for a group, exposed through ILKRowBaseModel by ID and Archive.
 ''' </summary>
 Public Class LKActivityGroupModel
-    Inherits Tortenix.Core.BaseModel
+    Inherits Tortenix.Xperios.Core.BaseModel
     Implements ILKRowBaseModel
     Public Property ActivityGroup As System.Guid
     Public Property ActivityGroupDsc As String

@@ -2,7 +2,7 @@
 ''' Lookup row for a level, exposed through ILKRowBaseModel by ID and Archive.
 ''' </summary>
 Public Class LKActivityLevelModel
-    Inherits Tortenix.Core.BaseModel
+    Inherits Tortenix.Xperios.Core.BaseModel
     Implements ILKRowBaseModel
     Public Property ActivityLevel As System.Guid
     Public Property ActivityLevelDsc As String

@@ -2,7 +2,7 @@
 ''' Lookup row for an activity, exposed through ILKRowBaseModel by ID and Archive.
 ''' </summary>
 Public Class LKActivityModel
-    Inherits Tortenix.Core.BaseModel
+    Inherits Tortenix.Xperios.Core.BaseModel
     Implements ILKRowBaseModel
     Public Property Activity As System.Guid
     Public Property ActivityDsc As String

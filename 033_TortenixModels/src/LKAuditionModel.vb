@@ -4,7 +4,7 @@ Imports System
 ''' Lookup row that mirrors syncAuditionModel member for member, with the same names and types,
 ''' but without DataMember markings.
 ''' </summary>
-Public Class LKAuditionModel : Inherits Core.BaseModel : Implements ILKRowBaseModel
+Public Class LKAuditionModel : Inherits Xperios.Core.BaseModel : Implements ILKRowBaseModel
 
   Public Sub New()
     MyBase.New

@@ -1,6 +1,6 @@
 Imports System
 
-Public Class LKAuditionSubjectModel : Inherits Core.BaseModel : Implements ILKRowBaseModel
+Public Class LKAuditionSubjectModel : Inherits Xperios.Core.BaseModel : Implements ILKRowBaseModel
 
   Public Sub New()
     MyBase.New

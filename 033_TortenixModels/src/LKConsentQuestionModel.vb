@@ -2,7 +2,7 @@
 ''' Lookup-list form of a consent question, carrying the same fields as the sync form.
 ''' </summary>
 Public Class LKConsentQuestionModel
-    Inherits Tortenix.Core.BaseModel
+    Inherits Tortenix.Xperios.Core.BaseModel
     Implements Tortenix.Models.ILKRowBaseModel
 
     Public Property ConsentQuestion As Guid

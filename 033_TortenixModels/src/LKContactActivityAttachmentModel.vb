@@ -2,7 +2,7 @@
 ''' Lookup-list row for an attachment; Archive marks the row archived.
 ''' </summary>
 Public Class LKContactActivityAttachmentModel
-    Inherits Tortenix.Core.BaseModel
+    Inherits Tortenix.Xperios.Core.BaseModel
     Implements Tortenix.Models.ILKRowBaseModel
 
     Public Property ContactActivityAttachment As Guid

@@ -2,7 +2,7 @@
 ''' Lookup-list row for a tracking event; unlike the sync form, it carries an Archive flag.
 ''' </summary>
 Public Class LKContactActivityEventModel
-    Inherits Tortenix.Core.BaseModel
+    Inherits Tortenix.Xperios.Core.BaseModel
     Implements Tortenix.Models.ILKRowBaseModel
 
     Public Property ContactActivityEvent As Guid

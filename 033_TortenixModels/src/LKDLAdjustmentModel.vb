@@ -2,7 +2,7 @@
 ''' Not a comment; see below.
 ''' </summary>
 Public Class LKDLAdjustmentModel
-	Inherits Tortenix.Core.BaseModel
+	Inherits Tortenix.Xperios.Core.BaseModel
 	Implements ILKRowBaseModel
 
 	Public Property TransID As Guid
@@ -35,7 +35,7 @@ Public Class LKDLAdjustmentModel
 	Public Property AuthorisedDate As Date?
 	Public Property AuthorisedBy As Guid?
 	Public Property AdjReason As String
-	Public Property Archive As Boolean
+	Public Property Archive As Boolean Implements ILKRowBaseModel.Archive
 
 	''' <summary>
 	''' Row identity is the transaction, so ID returns TransID; InvoiceTransLineID is a separate

@@ -37,5 +37,5 @@ Public Class LKDLCreditModel
     Public Property RequestReason As String
     Public Property RequiresFinanceSync As Boolean
     Public Property PrintRequired As Boolean
-    Public Property Archive As Boolean
+    Public Property Archive As Boolean Implements ILKRowBaseModel.Archive
 End Class

@@ -1,5 +1,5 @@
 Public Class LKDLRefundLineModel
-   Inherits Core.BaseModel
+   Inherits Xperios.Core.BaseModel
    Implements ILKRowBaseModel
 
    Public Property TransLineID As Guid

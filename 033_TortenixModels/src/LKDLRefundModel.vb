@@ -1,5 +1,5 @@
 Public Class LKDLRefundModel
-   Inherits Core.BaseModel
+   Inherits Xperios.Core.BaseModel
    Implements ILKRowBaseModel
 
    Public Property TransID As Guid

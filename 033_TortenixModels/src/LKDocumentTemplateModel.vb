@@ -3,7 +3,7 @@
 ''' DataMember attributes.
 ''' </summary>
 Public Class LKDocumentTemplateModel
-   Inherits Core.BaseModel
+   Inherits Xperios.Core.BaseModel
    Implements ILKRowBaseModel
 
 

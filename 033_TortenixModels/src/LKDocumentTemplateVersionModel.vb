@@ -1,5 +1,5 @@
 Public Class LKDocumentTemplateVersionModel
-   Inherits Core.BaseModel
+   Inherits Xperios.Core.BaseModel
    Implements ILKRowBaseModel
 
    Private _DocumentTemplateVersion As Guid

@@ -1,5 +1,5 @@
 Public Class LKEmailTemplateModel
-  Inherits Tortenix.Core.BaseModel
+  Inherits Tortenix.Xperios.Core.BaseModel
   Implements ILKRowBaseModel
 
   Public Property EmailTemplate() As Guid

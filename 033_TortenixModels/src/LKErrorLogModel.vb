@@ -1,5 +1,5 @@
 Public Class LKErrorLogModel
-  Inherits Tortenix.Core.BaseModel
+  Inherits Tortenix.Xperios.Core.BaseModel
   Implements ILKRowBaseModel
 
   Public Property ErrorLog() As Guid

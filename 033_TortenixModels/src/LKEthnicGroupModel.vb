@@ -1,5 +1,5 @@
 Public Class LKEthnicGroupModel
-  Inherits Tortenix.Core.BaseModel
+  Inherits Tortenix.Xperios.Core.BaseModel
   Implements ILKRowBaseModel
 
   Public Property EthnicGroup() As Guid

@@ -1,5 +1,5 @@
 Public Class LKEventDelegateExtraModel
-  Inherits Tortenix.Core.BaseModel
+  Inherits Tortenix.Xperios.Core.BaseModel
   Implements ILKRowBaseModel
 
   Public Property EventDelegateExtra() As Guid

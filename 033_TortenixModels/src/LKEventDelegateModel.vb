@@ -2,7 +2,7 @@
 ''' One pupil's booking on one event; through ILKRowBaseModel its ID is the EventDelegate key.
 ''' </summary>
 Public Class LKEventDelegateModel
-    Inherits Core.BaseModel
+    Inherits Xperios.Core.BaseModel
     Implements ILKRowBaseModel
 
 #Region " Delegate Model "

@@ -2,7 +2,7 @@
 ''' Lookup form of a pay scale point, with the same fields as syncPayScalePointModel plus Archive.
 ''' </summary>
 Public Class LKPayScalePointModel
-    Inherits Tortenix.Core.BaseModel
+    Inherits Tortenix.Xperios.Core.BaseModel
     Implements ILKRowBaseModel
 
     Public Property PayScalePoint As Guid

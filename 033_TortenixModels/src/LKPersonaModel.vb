@@ -1,5 +1,5 @@
 Public Class LKPersonaModel
-    Inherits Tortenix.Core.BaseModel
+    Inherits Tortenix.Xperios.Core.BaseModel
     Implements ILKRowBaseModel
 
     Public Property Persona As Guid

@@ -1,5 +1,5 @@
 Public Class LKProductLicenceModel
-    Inherits Tortenix.Core.BaseModel
+    Inherits Tortenix.Xperios.Core.BaseModel
     Implements ILKRowBaseModel
 
     Public Property ProductLicence As Guid

@@ -1,5 +1,5 @@
 Public Class LKProductModel
-    Inherits Tortenix.Core.BaseModel
+    Inherits Tortenix.Xperios.Core.BaseModel
     Implements ILKRowBaseModel
 
     Public Property ProductID As Guid

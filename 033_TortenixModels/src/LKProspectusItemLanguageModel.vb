@@ -1,5 +1,5 @@
 Public Class LKProspectusItemLanguageModel
-	Inherits Tortenix.Core.BaseModel
+	Inherits Tortenix.Xperios.Core.BaseModel
 	Implements ILKRowBaseModel
 	Public Property ProspectusItemLanguage As Guid
 

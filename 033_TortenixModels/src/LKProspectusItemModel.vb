@@ -1,5 +1,5 @@
 Public Class LKProspectusItemModel
-	Inherits Tortenix.Core.BaseModel
+	Inherits Tortenix.Xperios.Core.BaseModel
 	Implements ILKRowBaseModel
 	Public Property ProspectusItem As Guid
 

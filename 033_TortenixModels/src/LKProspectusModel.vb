@@ -1,5 +1,5 @@
 Public Class LKProspectusModel
-	Inherits Tortenix.Core.BaseModel
+	Inherits Tortenix.Xperios.Core.BaseModel
 	Implements ILKRowBaseModel
 	Public Property Prospectus As Guid
 

@@ -1,5 +1,5 @@
 Public Class LKProspectusVenueModel
-	Inherits Tortenix.Core.BaseModel
+	Inherits Tortenix.Xperios.Core.BaseModel
 	Implements ILKRowBaseModel
 	Public Property ProspectusVenue As Guid
 

@@ -5,7 +5,7 @@ Imports System.Runtime.Serialization
 ''' does not implement ILKRowBaseModel.
 ''' </summary>
 Public Class syncDLCreditLineModel
-	Inherits Tortenix.Core.BaseModel
+	Inherits Tortenix.Xperios.Core.BaseModel
 
 	<DataMember()>
 	Public Property TransLineID As Guid
@@ -32,7 +32,7 @@ Public Class syncDLCreditLineModel
 End Class
 
 Public Class LKDLCreditLineModel
-	Inherits Tortenix.Core.BaseModel
+	Inherits Tortenix.Xperios.Core.BaseModel
 	Implements ILKRowBaseModel
 
 	Public Property TransLineID As Guid
@@ -46,7 +46,7 @@ Public Class LKDLCreditLineModel
 	Public Property SourceType As Byte
 	Public Property SourceID As Guid?
 	Public Property LedgerCode As Guid
-	Public Property Archive As Boolean
+	Public Property Archive As Boolean Implements ILKRowBaseModel.Archive
 
 	''' <summary>
 	''' Each line is its own row keyed by TransLineID; TransID is not part of the key.

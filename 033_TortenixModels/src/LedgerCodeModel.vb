@@ -4,7 +4,7 @@ Imports System.Runtime.Serialization
 ''' Ledger code record; the key, description and reference are its three serialized fields.
 ''' </summary>
 Public Class LedgerCodeModel
-    Inherits Tortenix.Core.RecordCardBaseModel
+    Inherits Tortenix.Xperios.Core.RecordCardBaseModel
 
     <DataMember()> _
     Public Property LedgerCode As System.Guid

@@ -1,7 +1,7 @@
 Imports System.Runtime.Serialization
 
 Public Class MarketingListItemModel
-    Inherits Tortenix.Core.ListBaseModel
+    Inherits Tortenix.Xperios.Core.ListBaseModel
 
     <DataMember()> _
     Public Property MarketingListItem As System.Guid

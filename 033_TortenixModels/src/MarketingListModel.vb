@@ -1,7 +1,7 @@
 Imports System.Runtime.Serialization
 
 Public Class MarketingListModel
-    Inherits Tortenix.Core.RecordCardBaseModel
+    Inherits Tortenix.Xperios.Core.RecordCardBaseModel
 
     <DataMember()> _
     Public Property MarketingList As System.Guid

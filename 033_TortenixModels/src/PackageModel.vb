@@ -4,7 +4,7 @@ Imports System.Runtime.Serialization
 ''' A pupil's package for one academic year; InvoiceTransID is optional and starts as Nothing.
 ''' </summary>
 Public Class PackageModel
-    Inherits Tortenix.Core.ListBaseModel
+    Inherits Tortenix.Xperios.Core.ListBaseModel
 
     <DataMember()> _
     Public Property Package As System.Guid

@@ -1,7 +1,7 @@
 Imports System.Runtime.Serialization
 
 Public Class ParameterPortalModel
-    Inherits Tortenix.Core.RecordCardBaseModel
+    Inherits Tortenix.Xperios.Core.RecordCardBaseModel
 
     <DataMember()> _
     Public Property ParameterPortal As System.Guid

@@ -2,7 +2,7 @@
 ''' Model for tblSMSPurchaseLog
 ''' </summary>
 Public Class SMSPurchaseLogModel
-  Inherits Tortenix.Core.ListBaseModel
+  Inherits Tortenix.Xperios.Core.ListBaseModel
 
   <Runtime.Serialization.DataMember()> Public Property TransID As Guid = Guid.NewGuid
   <Runtime.Serialization.DataMember()> Public Property CustomerID As Guid = Guid.Empty

@@ -2,7 +2,7 @@ Imports System.Runtime.Serialization
 Imports Newtonsoft.Json
 
 Public Class SchoolTypeModel
-    Inherits Core.RecordCardBaseModel
+    Inherits Xperios.Core.RecordCardBaseModel
 
 #Region " Constructors "
 

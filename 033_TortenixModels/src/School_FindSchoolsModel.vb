@@ -6,7 +6,7 @@ Imports System.Runtime.Serialization
 ''' unfilled row reads as blank text.
 ''' </summary>
 Public Class School_FindSchoolsModel
-  Inherits Global.Tortenix.Core.ListBaseModel
+  Inherits Global.Tortenix.Xperios.Core.ListBaseModel
 
 
   Public Sub New()

@@ -6,7 +6,7 @@ Imports System.Runtime.Serialization
 ''' date starts as Nothing, so an unfilled row carries no ID and no date.
 ''' </summary>
 Public Class ServiceType_SelectChangeRequestTasksModel
-  Inherits Global.Tortenix.Core.ListBaseModel
+  Inherits Global.Tortenix.Xperios.Core.ListBaseModel
 
 
   Public Sub New()

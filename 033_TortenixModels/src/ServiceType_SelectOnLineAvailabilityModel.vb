@@ -5,7 +5,7 @@ Imports System.Runtime.Serialization
 ''' List row pairing a service type category with its description.
 ''' </summary>
 Public Class ServiceType_SelectOnLineAvailabilityModel
-  Inherits Global.Tortenix.Core.ListBaseModel
+  Inherits Global.Tortenix.Xperios.Core.ListBaseModel
 
 
   Public Sub New()

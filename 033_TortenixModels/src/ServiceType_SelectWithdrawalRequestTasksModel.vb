@@ -6,7 +6,7 @@ Imports System.Runtime.Serialization
 ''' request row, with LeaveRequestDate and LeaveRequestInfo in place of the change request fields.
 ''' </summary>
 Public Class ServiceType_SelectWithdrawalRequestTasksModel
-  Inherits Global.Tortenix.Core.ListBaseModel
+  Inherits Global.Tortenix.Xperios.Core.ListBaseModel
 
 
   Public Sub New()

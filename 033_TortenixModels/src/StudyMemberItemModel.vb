@@ -2,7 +2,7 @@
 ''' Model for tblStudyMemberItem
 ''' </summary>
 Public Class StudyMemberItemModel
-  Inherits Tortenix.Core.ListBaseModel
+  Inherits Tortenix.Xperios.Core.ListBaseModel
 
   ''' <summary>
   ''' Each new instance gets a fresh key, so unsaved records stay distinct.

@@ -6,7 +6,7 @@ Imports System.Runtime.Serialization
 ''' alongside the study details.
 ''' </summary>
 Public Class StudyMember_SelectByContactModel
-  Inherits Global.Tortenix.Core.ListBaseModel
+  Inherits Global.Tortenix.Xperios.Core.ListBaseModel
 
 
   Public Sub New()

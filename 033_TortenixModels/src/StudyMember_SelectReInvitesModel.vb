@@ -7,7 +7,7 @@ Imports System.Runtime.Serialization
 ''' message.
 ''' </summary>
 Public Class StudyMember_SelectReInvitesModel
-  Inherits Global.Tortenix.Core.ListBaseModel
+  Inherits Global.Tortenix.Xperios.Core.ListBaseModel
 
 
   Public Sub New()

@@ -6,7 +6,7 @@ Imports Newtonsoft.Json
 ''' agree with ContractedWeeks or with the three yearly totals.
 ''' </summary>
 Public Class TeacherContractYearModel
-    Inherits Tortenix.Core.ListBaseModel
+    Inherits Tortenix.Xperios.Core.ListBaseModel
 
 #Region "Properties"
     ''' <summary>

@@ -1,5 +1,5 @@
 Imports System.Runtime.Serialization
-Imports Tortenix.Core.ListBaseModel
+Imports Tortenix.Xperios.Core.ListBaseModel
 Imports Tortenix.Core
 
 ''' <summary>

@@ -1,7 +1,7 @@
 Imports System.Runtime.Serialization
 
 Public Class VisionAssignment_Select_VisionAssignmentByIdModel
-    Inherits Tortenix.Core.ListBaseModel
+    Inherits Tortenix.Xperios.Core.ListBaseModel
     ''' <summary>
     ''' Each new instance gets a fresh Guid, so a record never starts with an empty id.
     ''' </summary>

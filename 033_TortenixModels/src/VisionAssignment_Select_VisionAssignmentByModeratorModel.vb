@@ -1,7 +1,7 @@
 Imports System.Runtime.Serialization
 
 Public Class VisionAssignment_Select_VisionAssignmentByModeratorModel
-    Inherits Tortenix.Core.ListBaseModel
+    Inherits Tortenix.Xperios.Core.ListBaseModel
     ''' <summary>
     ''' A new instance always starts with its own fresh Guid, never Guid.Empty.
     ''' </summary>

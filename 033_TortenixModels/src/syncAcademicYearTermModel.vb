@@ -3,7 +3,7 @@
 ''' and its name is used as the member name, so renaming one changes that data.
 ''' </summary>
 Public Class syncAcademicYearTermModel
-    Inherits Tortenix.Core.BaseModel
+    Inherits Tortenix.Xperios.Core.BaseModel
     <System.Runtime.Serialization.DataMember()>
     Public Property AcademicYearTerm As System.Guid
     <System.Runtime.Serialization.DataMember()>

@@ -3,7 +3,7 @@
 ''' matching the lookup row.
 ''' </summary>
 Public Class syncActivityCancelReasonModel
-    Inherits Tortenix.Core.BaseModel
+    Inherits Tortenix.Xperios.Core.BaseModel
     <System.Runtime.Serialization.DataMember()>
     Public Property ActivityCancelReason As System.Guid
     <System.Runtime.Serialization.DataMember()>

@@ -3,7 +3,7 @@
 ''' flag.
 ''' </summary>
 Public Class syncActivityGroupModel
-    Inherits Tortenix.Core.BaseModel
+    Inherits Tortenix.Xperios.Core.BaseModel
     <System.Runtime.Serialization.DataMember()>
     Public Property ActivityGroup As System.Guid
     <System.Runtime.Serialization.DataMember()>

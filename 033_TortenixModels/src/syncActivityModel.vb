@@ -2,7 +2,7 @@
 ''' Serialised activity. Unlike the other lookups, it carries two optional references.
 ''' </summary>
 Public Class syncActivityModel
-    Inherits Tortenix.Core.BaseModel
+    Inherits Tortenix.Xperios.Core.BaseModel
     <System.Runtime.Serialization.DataMember()>
     Public Property Activity As System.Guid
     <System.Runtime.Serialization.DataMember()>

@@ -4,7 +4,7 @@ Imports System.Runtime.Serialization
 ''' Wire shape of an audition. Guid? members may be left empty; unset Guid and Date members read as
 ''' Guid.Empty and Date.MinValue.
 ''' </summary>
-Public Class syncAuditionModel : Inherits Tortenix.Core.BaseModel
+Public Class syncAuditionModel : Inherits Tortenix.Xperios.Core.BaseModel
 
   Public Sub New()
     MyBase.New()

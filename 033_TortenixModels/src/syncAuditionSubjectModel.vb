@@ -3,7 +3,7 @@ Imports System.Runtime.Serialization
 ''' <summary>
 ''' Links one Audition to one Subject, keyed by its own AuditionSubject.
 ''' </summary>
-Public Class syncAuditionSubjectModel : Inherits Tortenix.Core.BaseModel
+Public Class syncAuditionSubjectModel : Inherits Tortenix.Xperios.Core.BaseModel
 
   Public Sub New()
     MyBase.New

@@ -5,7 +5,7 @@ Imports System.Runtime.Serialization
 ''' including Archive.
 ''' </summary>
 Public Class syncConsentQuestionModel
-    Inherits Tortenix.Core.BaseModel
+    Inherits Tortenix.Xperios.Core.BaseModel
 
     <DataMember>
     Public Property ConsentQuestion As Guid

@@ -4,7 +4,7 @@ Imports System.Runtime.Serialization
 ''' Sync form of an attachment; it carries no Archive flag, unlike the lookup form.
 ''' </summary>
 Public Class syncContactActivityAttachmentModel
-    Inherits Tortenix.Core.BaseModel
+    Inherits Tortenix.Xperios.Core.BaseModel
 
     <DataMember>
     Public Property ContactActivityAttachment As Guid

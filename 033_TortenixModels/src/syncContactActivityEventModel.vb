@@ -4,7 +4,7 @@ Imports System.Runtime.Serialization
 ''' Sync form of a tracking event, linked to its sent item by ContactActivityItem.
 ''' </summary>
 Public Class syncContactActivityEventModel
-    Inherits Tortenix.Core.BaseModel
+    Inherits Tortenix.Xperios.Core.BaseModel
 
     <DataMember>
     Public Property ContactActivityEvent As Guid

@@ -4,7 +4,7 @@ Imports System.Runtime.Serialization
 ''' Sync form of one sent item within a contact activity.
 ''' </summary>
 Public Class syncContactActivityItemModel
-    Inherits Tortenix.Core.BaseModel
+    Inherits Tortenix.Xperios.Core.BaseModel
 
     <DataMember>
     Public Property ContactActivityItem As Guid

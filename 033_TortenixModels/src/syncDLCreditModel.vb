@@ -4,7 +4,7 @@ Imports System.Runtime.Serialization
 ''' Unlike the line and adjustment row models, this has no Archive flag and no ID property.
 ''' </summary>
 Public Class syncDLCreditModel
-	Inherits Tortenix.Core.BaseModel
+	Inherits Tortenix.Xperios.Core.BaseModel
 
 	<DataMember()>
 	Public Property TransID As Guid

@@ -5,7 +5,7 @@ Imports System.Runtime.Serialization
 ''' flag, unlike LKDLRefundLineModel.
 ''' </summary>
 Public Class syncDLRefundLineModel
-   Inherits Core.BaseModel
+   Inherits Xperios.Core.BaseModel
 
 
    Private _TransLineID As Guid

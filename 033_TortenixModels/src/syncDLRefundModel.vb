@@ -5,7 +5,7 @@ Imports System.Runtime.Serialization
 ''' archive flag, unlike LKDLRefundModel.
 ''' </summary>
 Public Class syncDLRefundModel
-   Inherits Core.BaseModel
+   Inherits Xperios.Core.BaseModel
 
 
    Private _TransID As Guid

@@ -5,7 +5,7 @@ Imports System.Runtime.Serialization
 ''' syncDocumentTemplateVersionModel rows, keyed back through DocumentTemplate.
 ''' </summary>
 Public Class syncDocumentTemplateModel
-   Inherits Core.BaseModel
+   Inherits Xperios.Core.BaseModel
 
 
    Private _DocumentTemplate As Guid

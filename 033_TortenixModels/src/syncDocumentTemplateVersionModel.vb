@@ -5,7 +5,7 @@ Imports System.Runtime.Serialization
 ''' DocumentTemplateVersion identifies this version.
 ''' </summary>
 Public Class syncDocumentTemplateVersionModel
-   Inherits Core.BaseModel
+   Inherits Xperios.Core.BaseModel
 
 
    Private _DocumentTemplateVersion As Guid

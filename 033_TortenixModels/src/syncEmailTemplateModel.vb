@@ -5,7 +5,7 @@ Imports Newtonsoft.Json
 ''' Sync form of an email template, with the HTML and plain bodies held as separate members.
 ''' </summary>
 Public Class syncEmailTemplateModel
-  Inherits Tortenix.Core.BaseModel
+  Inherits Tortenix.Xperios.Core.BaseModel
 
   <DataMember()> Public Property EmailTemplate() As Guid
   <DataMember()> Public Property EmailTemplateDsc() As String

@@ -2,7 +2,7 @@ Imports System.Runtime.Serialization
 Imports Newtonsoft.Json
 
 Public Class syncErrorLogModel
-  Inherits Tortenix.Core.BaseModel
+  Inherits Tortenix.Xperios.Core.BaseModel
 
   <DataMember()> Public Property ErrorLog() As Guid
   <DataMember()> Public Property ErrorLogDsc() As String

@@ -5,7 +5,7 @@ Imports Newtonsoft.Json
 ''' Sync form of an ethnic group, carrying the same five members as the lookup form.
 ''' </summary>
 Public Class syncEthnicGroupModel
-  Inherits Tortenix.Core.BaseModel
+  Inherits Tortenix.Xperios.Core.BaseModel
 
   <DataMember()> Public Property EthnicGroup() As Guid
   <DataMember()> Public Property EthnicGroupDsc() As String

@@ -5,7 +5,7 @@ Imports Newtonsoft.Json
 ''' Unlike the lookup form, this sync form has no Archive member.
 ''' </summary>
 Public Class syncEventDelegateExtraModel
-  Inherits Tortenix.Core.BaseModel
+  Inherits Tortenix.Xperios.Core.BaseModel
 
   <DataMember()> Public Property EventDelegateExtra() As Guid
   <DataMember()> Public Property EventExtra() As Guid

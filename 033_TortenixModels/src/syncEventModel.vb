@@ -6,7 +6,7 @@ Imports Newtonsoft.Json
 ''' travels as one record.
 ''' </summary>
 Public Class syncEventModel
-  Inherits Core.BaseModel
+  Inherits Xperios.Core.BaseModel
 
   Public Sub New()
   End Sub

@@ -3,7 +3,7 @@
 ''' the archive flag is not carried.
 ''' </summary>
 Public Class syncPayScalePointModel
-    Inherits Tortenix.Core.BaseModel
+    Inherits Tortenix.Xperios.Core.BaseModel
 
     <Runtime.Serialization.DataMember>
     Public Property PayScalePoint As Guid

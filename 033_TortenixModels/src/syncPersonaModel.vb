@@ -3,7 +3,7 @@
 ''' ILKRowBaseModel.
 ''' </summary>
 Public Class syncPersonaModel
-    Inherits Tortenix.Core.BaseModel
+    Inherits Tortenix.Xperios.Core.BaseModel
 
     <Runtime.Serialization.DataMember>
     Public Property Persona As Guid

@@ -2,7 +2,7 @@
 ''' Serializable licence record. It has no Archive member, so only the lookup form holds that flag.
 ''' </summary>
 Public Class syncProductLicenceModel
-    Inherits Tortenix.Core.BaseModel
+    Inherits Tortenix.Xperios.Core.BaseModel
 
     <Runtime.Serialization.DataMember>
     Public Property ProductLicence As Guid

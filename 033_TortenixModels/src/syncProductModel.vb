@@ -2,7 +2,7 @@
 ''' Serializable product record, which carries Archive alongside ProductID and ProductName.
 ''' </summary>
 Public Class syncProductModel
-    Inherits Tortenix.Core.BaseModel
+    Inherits Tortenix.Xperios.Core.BaseModel
 
     <Runtime.Serialization.DataMember>
     Public Property ProductID As Guid

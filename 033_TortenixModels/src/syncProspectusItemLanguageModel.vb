@@ -2,7 +2,7 @@
 ''' Translated text for one prospectus item in one language. It has no Archive member.
 ''' </summary>
 Public Class syncProspectusItemLanguageModel
-    Inherits Tortenix.Core.BaseModel
+    Inherits Tortenix.Xperios.Core.BaseModel
 
     <Runtime.Serialization.DataMember>
     Public Property ProspectusItemLanguage As Guid

@@ -5,7 +5,7 @@ Imports System.Runtime.Serialization
 ''' ILKRowBaseModel, so it exposes no ID.
 ''' </summary>
 Public Class syncProspectusItemModel
-	Inherits Tortenix.Core.BaseModel
+	Inherits Tortenix.Xperios.Core.BaseModel
 	<DataMember()>
 	Public Property ProspectusItem As Guid
 	<DataMember()>

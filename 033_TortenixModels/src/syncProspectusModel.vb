@@ -4,7 +4,7 @@ Imports System.Runtime.Serialization
 ''' Same fields as LKProspectusModel, but with no ID property or ILKRowBaseModel.
 ''' </summary>
 Public Class syncProspectusModel
-	Inherits Tortenix.Core.BaseModel
+	Inherits Tortenix.Xperios.Core.BaseModel
 	<DataMember()>
 	Public Property Prospectus As Guid
 	<DataMember()>

@@ -4,7 +4,7 @@ Imports System.Runtime.Serialization
 ''' Unlike LKProspectusVenueModel, this sync shape carries no Archive flag.
 ''' </summary>
 Public Class syncProspectusVenueModel
-	Inherits Tortenix.Core.BaseModel
+	Inherits Tortenix.Xperios.Core.BaseModel
 	<DataMember()>
 	Public Property ProspectusVenue As Guid
 	<DataMember()>

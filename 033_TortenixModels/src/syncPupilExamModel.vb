@@ -1,7 +1,7 @@
 Imports System.Runtime.Serialization
 
 Public Class syncPupilExamModel
-	Inherits Tortenix.Core.BaseModel
+	Inherits Tortenix.Xperios.Core.BaseModel
 	<DataMember()>
 	Public Property PupilExam As Guid
 	<DataMember()>

@@ -4,7 +4,7 @@ Imports System.Runtime.Serialization
 ''' Flattens a pupil, two contacts, any hired resource and one payment into a single record.
 ''' </summary>
 Public Class Diary_SelectPupilDetailModel
-    Inherits Tortenix.Core.ListBaseModel
+    Inherits Tortenix.Xperios.Core.ListBaseModel
 
     <DataMember()>
     Public Property FirstName As String = ""

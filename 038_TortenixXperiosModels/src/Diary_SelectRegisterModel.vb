@@ -5,7 +5,7 @@ Imports System.Runtime.Serialization
 ''' Nothing, so a shorter course leaves its later slots empty.
 ''' </summary>
 Public Class Diary_SelectRegisterModel
-    Inherits Tortenix.Core.ListBaseModel
+    Inherits Tortenix.Xperios.Core.ListBaseModel
 
     ''' <summary>
     ''' This is a Guid that identifies the plan year, not a calendar year number.

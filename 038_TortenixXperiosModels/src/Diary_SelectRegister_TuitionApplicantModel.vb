@@ -3,7 +3,7 @@
 ''' Nothing in a session member means no value and is distinct from Guid.Empty.
 ''' </summary>
 Public Class Diary_SelectRegister_TuitionApplicantModel
-    Inherits Tortenix.Core.BaseModel
+    Inherits Tortenix.Xperios.Core.BaseModel
 
     ''' <summary>
     ''' Get or set the attribute ActivityPlanYear

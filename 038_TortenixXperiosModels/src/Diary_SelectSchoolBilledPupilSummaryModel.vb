@@ -3,7 +3,7 @@
 ''' instances differ. Compare it with stored ids only after a real id has been assigned.
 ''' </summary>
 Public Class Diary_SelectSchoolBilledPupilSummaryModel
-    Inherits Tortenix.Core.ListBaseModel
+    Inherits Tortenix.Xperios.Core.ListBaseModel
 
     ''' <summary>
     ''' Get or set the attribute DiaryID

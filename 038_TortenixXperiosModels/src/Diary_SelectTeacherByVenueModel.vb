@@ -3,7 +3,7 @@
 ''' therefore still carries a non-empty id that was never read from a stored contact.
 ''' </summary>
 Public Class Diary_SelectTeacherByVenueModel
-    Inherits Tortenix.Core.ListBaseModel
+    Inherits Tortenix.Xperios.Core.ListBaseModel
 
     ''' <summary>
     ''' Get or set the attribute ContactID

@@ -2,7 +2,7 @@
 ''' SessionNo is nullable, so Nothing means no session number and differs from 0.
 ''' </summary>
 Public Class Diary_SelectTermStartSessionNoByActivityPlanYearModel
-    Inherits Tortenix.Core.ListBaseModel
+    Inherits Tortenix.Xperios.Core.ListBaseModel
 
     ''' <summary>
     ''' Get or set the attribute SessionNo

@@ -25,4 +25,8 @@ Public Class Installment
         Me.OriginalAmount = originalAmount
         Me.AddedAmount = addedAmount
     End Sub
+    Public Sub New(scheduleDate As Date, scheduleAmount As Decimal)
+        Me.ScheduleDate = scheduleDate
+        Me.ScheduleAmount = scheduleAmount
+    End Sub
 End Class

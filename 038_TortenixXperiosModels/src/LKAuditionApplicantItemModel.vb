@@ -48,5 +48,5 @@ Public Overloads ReadOnly Property ID As Guid Implements ILKRowBaseModel.ID
     ''' <summary>
     ''' Has no DataMember attribute, so a data contract on this type leaves it out.
     ''' </summary>
-    Public Property Archive As Boolean Implements ILKActivtyModel.Archive
+    Public Property Archive As Boolean Implements ILKRowBaseModel.Archive
 End Class

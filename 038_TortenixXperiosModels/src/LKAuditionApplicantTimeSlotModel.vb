@@ -27,5 +27,5 @@ Public Overloads ReadOnly Property ID As Guid Implements ILKRowBaseModel.ID
     ''' <summary>
     ''' Not marked DataMember, so it is not part of any data contract.
     ''' </summary>
-    Public Property Archive As Boolean Implements ILKActivtyModel.Archive
+    Public Property Archive As Boolean Implements ILKRowBaseModel.Archive
 End Class

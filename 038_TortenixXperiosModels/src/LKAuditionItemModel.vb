@@ -61,5 +61,5 @@ Public Overloads ReadOnly Property ID As Guid Implements ILKRowBaseModel.ID
     ''' <summary>
     ''' Not marked DataMember, so a data contract omits it.
     ''' </summary>
-    Public Property Archive As Boolean Implements ILKActivtyModel.Archive
+    Public Property Archive As Boolean Implements ILKRowBaseModel.Archive
 End Class

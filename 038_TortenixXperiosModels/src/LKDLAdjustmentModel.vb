@@ -80,7 +80,7 @@ Public Class LKDLAdjustmentModel : Inherits BaseModel : Implements ILKRowBaseMod
     ''' <summary>
     ''' New records start unarchived.
     ''' </summary>
-    <DataMember> Public Property Archive As Boolean = False
+    <DataMember> Public Property Archive As Boolean = False Implements ILKRowBaseModel.Archive
     ''' <summary>
     ''' Row key for ILKRowBaseModel; always the TransID, so an unset TransID gives Guid.Empty as
     ''' the key.

@@ -27,7 +27,7 @@ Public Class LKDiscountCodeModel : Inherits BaseModel : Implements ILKRowBaseMod
     <DataMember> Public Property ExamSession As Guid?
     <DataMember> Public Property EventID As Guid?
 
-    <DataMember> Public Property Archive As Boolean = False
+    <DataMember> Public Property Archive As Boolean = False Implements ILKRowBaseModel.Archive
     ''' <summary>
     ''' Row key for ILKRowBaseModel; always the DiscountCodeID.
     ''' </summary>

@@ -37,7 +37,7 @@ Public Class LKIssueKnownModel
     Public Property DateRead As Date?
 
     Public Property Archive As Boolean Implements ILKRowBaseModel.Archive
-    Public ReadOnly Property ID As Guid Implements IRowBaseModel.ID
+    Public ReadOnly Property ID As Guid Implements ILKRowBaseModel.ID
         Get
             Return IssueKnown
         End Get

@@ -96,7 +96,7 @@ Public Class LKIssueModel
     ''' <summary>
     ''' ID mirrors IssueID. Like Archive, it carries no DataMember attribute.
     ''' </summary>
-    Public ReadOnly Property ID As Guid Implements IRowBaseModel.ID
+    Public ReadOnly Property ID As Guid Implements ILKRowBaseModel.ID
         Get
             Return IssueID
         End Get

@@ -24,7 +24,7 @@ Public Class LKIssueSeverityModel
     ''' <summary>
     ''' ID mirrors IssueSeverity, the key that LKIssueModel.IssueSeverity refers to.
     ''' </summary>
-    Public ReadOnly Property ID As Guid Implements IRowBaseModel.ID
+    Public ReadOnly Property ID As Guid Implements ILKRowBaseModel.ID
         Get
             Return IssueSeverity
         End Get

@@ -27,7 +27,7 @@ Public Class LKIssueTeamMemberModel
     ''' <summary>
     ''' ID is IssueTeamMember, the membership row key, not UserID.
     ''' </summary>
-    Public ReadOnly Property ID As Guid Implements IRowBaseModel.ID
+    Public ReadOnly Property ID As Guid Implements ILKRowBaseModel.ID
         Get
             Return IssueTeamMember
         End Get

@@ -21,7 +21,7 @@ Public Class LKIssueTeamModel
     Public Property CRMTeam As Boolean
 
     Public Property Archive As Boolean Implements ILKRowBaseModel.Archive
-    Public ReadOnly Property ID As Guid Implements IRowBaseModel.ID
+    Public ReadOnly Property ID As Guid Implements ILKRowBaseModel.ID
         Get
             ' ID mirrors IssueTeam, the key also held by LKIssueModel.IssueTeam and
             ' LKIssueTeamMemberModel.IssueTeam.

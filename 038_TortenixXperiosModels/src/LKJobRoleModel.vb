@@ -16,7 +16,7 @@ Public Class LKJobRoleModel
     Public Property JobRoleDsc As String
 
     Public Property Archive As Boolean Implements ILKRowBaseModel.Archive
-    Public ReadOnly Property ID As Guid Implements IRowBaseModel.ID
+    Public ReadOnly Property ID As Guid Implements ILKRowBaseModel.ID
         Get
             Return JobRole
         End Get

@@ -19,7 +19,7 @@ Public Class LKLanguageModel
     Public Property LanguageCode As String
 
     Public Property Archive As Boolean Implements ILKRowBaseModel.Archive
-    Public ReadOnly Property ID As Guid Implements IRowBaseModel.ID
+    Public ReadOnly Property ID As Guid Implements ILKRowBaseModel.ID
         Get
             ' ID mirrors the Language key.
             Return Language

@@ -19,7 +19,7 @@ Public Class LKLearningDurationModel
     Public Property Position As Integer
 
     Public Property Archive As Boolean Implements ILKRowBaseModel.Archive
-    Public ReadOnly Property ID As Guid Implements IRowBaseModel.ID
+    Public ReadOnly Property ID As Guid Implements ILKRowBaseModel.ID
         Get
             ' ID mirrors LearningDuration.
             Return LearningDuration

@@ -65,7 +65,7 @@ Public Class LKPupilExamModel
     ''' Archive is not serialized, so its value does not travel with the record.
     ''' </summary>
     <IgnoreDataMember>
-    Public Property Archive As Boolean Implements IRowBaseModel.Archive
+    Public Property Archive As Boolean Implements ILKRowBaseModel.Archive
 
     ''' <summary>
     ''' Kept out of serialization because it has no setter and is derived from PupilExam.

@@ -29,7 +29,7 @@ Public Class LKReleaseNoteModel
 
 #Region " ILKRowBaseModel, IBaseModel Properties "
 
-  ReadOnly Property ID As Guid Implements IBaseModel.ID, ILKRowBaseModel.ID
+  ReadOnly Property ID As Guid Implements ILKRowBaseModel.ID
     Get
       Return ReleaseNote
     End Get

@@ -44,7 +44,7 @@ Public Class LKRemissionEvidenceModel
 
 #Region " ILKRowBaseModel, IBaseModel Properties "
 
-  ReadOnly Property ID As Guid Implements IBaseModel.ID, ILKRowBaseModel.ID
+  ReadOnly Property ID As Guid Implements ILKRowBaseModel.ID
     Get
       Return RemissionEvidence
     End Get

@@ -45,7 +45,7 @@ Public Class LKRemissionModel
 
 #Region " ILKRowBaseModel, IBaseModel Properties "
 
-  ReadOnly Property ID As Guid Implements IBaseModel.ID, ILKRowBaseModel.ID
+  ReadOnly Property ID As Guid Implements ILKRowBaseModel.ID
     Get
       Return Remission
     End Get

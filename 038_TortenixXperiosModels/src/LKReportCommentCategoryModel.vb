@@ -27,7 +27,7 @@ Public Class LKReportCommentCategoryModel
 
 #Region " ILKRowBaseModel, IBaseModel Properties "
 
-  ReadOnly Property ID As Guid Implements IBaseModel.ID, ILKRowBaseModel.ID
+  ReadOnly Property ID As Guid Implements ILKRowBaseModel.ID
     Get
       Return ReportCommentCategory
     End Get

@@ -28,7 +28,7 @@ Public Class LKReportDisciplineModel
 
 #Region " ILKRowBaseModel, IBaseModel Properties "
 
-  ReadOnly Property ID As Guid Implements IBaseModel.ID, ILKRowBaseModel.ID
+  ReadOnly Property ID As Guid Implements ILKRowBaseModel.ID
     Get
       Return ReportDiscipline
     End Get

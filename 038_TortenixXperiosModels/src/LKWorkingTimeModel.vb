@@ -124,7 +124,7 @@ Public Class LKWorkingTimeModel
     ''' <summary>
     ''' The interface key is the WorkingTime Guid, so setting WorkingTime changes ID too.
     ''' </summary>
-    Public ReadOnly Property ID As Guid Implements ILKBaseModel.ID
+    Public ReadOnly Property ID As Guid Implements ILKRowBaseModel.ID
         Get
             Return WorkingTime
         End Get

@@ -533,6 +533,8 @@ End Function
         FindSiblingsAcrossGroup = 3
         FindSiblingsAcrossTuition = 4
         FindSiblingsAcrossResources = 5
+        FindSiblingsAcrossGroupsAndTuition = FindSiblingsAcrossGroupAndTuition
+        FindSiblingsAcrossGroups = FindSiblingsAcrossGroup
     End Enum
 
     ''' <summary>

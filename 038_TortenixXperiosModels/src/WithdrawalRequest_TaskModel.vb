@@ -17,6 +17,12 @@ Public Class WithdrawalRequest_TaskModel
         StudyMember 'Point to [vw_tmcPupilStudy].[ID] 
         TuitionApplicant 'Point to [vw_tmcPupiltuition].[ID]
         Hire 'Point to [vw_tmcPupilhire].[ID]
+        ' Names the proxies use for the same kinds.
+        Audition = AuditionApplicant
+        [Event] = EventDelegate
+        GroupMembership = GroupMember
+        Tuition = TuitionApplicant
+        Hire_Request = Hire
     End Enum
 #End Region
 
