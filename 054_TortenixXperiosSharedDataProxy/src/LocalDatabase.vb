@@ -569,7 +569,7 @@ Download:
         ' last 7 days, or when a different school started one within the last hour. Either way the
         ' fresh reply is returned and nothing is uploaded.
         If ModelVal.DateUploadCompleted <> Nothing AndAlso ModelVal.DateUploadCompleted > DateAdd(DateInterval.Day, -7, Date.Now) OrElse
-           ModelVal.DateUploadStarted <> Nothing AndAlso ModelVal.SchoolID <> ZendevioID AndAlso ModelVal.DateUploadStarted > DateAdd(DateInterval.Hour, -1, Date.Now) Then
+           ModelVal.DateUploadStarted <> Nothing AndAlso ModelVal.ZendevioID <> ZendevioID AndAlso ModelVal.DateUploadStarted > DateAdd(DateInterval.Hour, -1, Date.Now) Then
             Return RetVal
         End If
 
@@ -610,9 +610,9 @@ Download:
         ' DateUploadCompleted stays empty until the file is stored.
         ModelVal.DateUploadStarted = Date.Now
         ModelVal.DateUploadCompleted = Nothing
-        ModelVal.SchoolID = ZendevioID
+        ModelVal.ZendevioID = ZendevioID
         Using cbm As New AzureBlobManagerProxy
-            RetVal = Await cbm.SaveTextAsync(DataEnums.AzureStoreAccountEnum.Application, JsonConvert.SerializeObject(ModelVal), CustomerNo, "Sync", "SyncUpload.json", "application/json")
+            RetVal = Await cbm.SaveTextAsync(DataEnums.AzureStoreAccountEnum.Application, JsonConvert.SerializeObject(ModelVal), CustomerNo, "Sync", "SyncUpload.json", "application/json", DataEnums.BlobCreateOptionEnum.CreateAsPrivate)
             If RetVal.Success = False Then Return RetVal
             ' This reports the percent of the zip sent, converted to Integer: 2,500,000 of
             ' 10,000,000 bytes reports 25. UploadProgress must not be Nothing here, unlike
@@ -632,7 +632,7 @@ Download:
             ' This is set only after the file upload succeeds. A failed upload leaves a started
             ' marker that blocks other schools for up to an hour.
             ModelVal.DateUploadCompleted = Date.Now
-            RetVal = Await cbm.SaveTextAsync(DataEnums.AzureStoreAccountEnum.Application, JsonConvert.SerializeObject(ModelVal), CustomerNo, "Sync", "SyncUpload.json", "application/json")
+            RetVal = Await cbm.SaveTextAsync(DataEnums.AzureStoreAccountEnum.Application, JsonConvert.SerializeObject(ModelVal), CustomerNo, "Sync", "SyncUpload.json", "application/json", DataEnums.BlobCreateOptionEnum.CreateAsPrivate)
             If RetVal.Success = False Then Return RetVal
             Try
                 File.Delete(ZipName)

@@ -38,8 +38,8 @@ Public Class TortenixBaseProxy
     Public Shared Sub SetWebAccessDefaults(GetHttpClient As Func(Of Task(Of HttpClient)), Optional ConnectionAlwaysAvailable As Boolean = False)
         SecureHttpClient = GetHttpClient
         ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls Or SecurityProtocolType.Tls11 Or SecurityProtocolType.Tls12
-        Tortenix.Core.ProxyHelper.MasterAPIKey = "YOUR-MASTER-API-KEY"
-        Tortenix.Core.ProxyHelper.ZendevioAPIKey = "YOUR-ZENDEVIO-API-KEY"
+        ProxyHelper.MasterAPIKey = "YOUR-MASTER-API-KEY"
+        ProxyHelper.ZendevioAPIKey = "YOUR-ZENDEVIO-API-KEY"
         BaseProxy.ConnectionAlwaysAvailable = ConnectionAlwaysAvailable
     End Sub
 

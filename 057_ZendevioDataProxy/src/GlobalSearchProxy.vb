@@ -32,7 +32,7 @@ End Class
 Public Class GlobalSearchContext
 
     Public Property FilterValue As String
-    Public Property FilterMatch As ZendevioEnums.FilterMatchEnum = ZendevioEnums.FilterMatchEnum.AllContains
+    Public Property FilterMatch As ZendevioEnums.FilterMatchEnum = ZendevioEnums.FilterMatchEnum.Contains
     Public Property ZendevioContactRead As ZendevioEnums.ZendevioContactReadEnum
     Public Property LoggedInZendevioID As Guid
     Public Property GroupTake As Integer
@@ -54,7 +54,7 @@ Public Class GlobalSearchContext
     Public Sub New(LoggedInZendevioID As Guid,
                    FilterValue As String,
                    Optional ZendevioContactRead As ZendevioEnums.ZendevioContactReadEnum = 7,
-                   Optional FilterMatch As ZendevioEnums.FilterMatchEnum = ZendevioEnums.FilterMatchEnum.AllContains,
+                   Optional FilterMatch As ZendevioEnums.FilterMatchEnum = ZendevioEnums.FilterMatchEnum.Contains,
                    Optional GroupTake As Integer = 10,
                    Optional UserTake As Integer = 25)
 

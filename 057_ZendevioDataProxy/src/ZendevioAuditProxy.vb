@@ -92,7 +92,7 @@ Public Class ZendevioAuditProxy
         Dim m As New ZendevioAuditModel With {
             .ZendevioAudit = Guid.NewGuid,
             .ZendevioAuditDateStamp = Date.Now,
-            .ZendevioAuditType = ZendevioAuditType.WebBrowserLogin,
+            .ZendevioAuditType = ZendevioAuditModel.ZendevioAuditTypeEnum.Login,
             .AuditDetailsXML = ""
         }
         With m
@@ -122,7 +122,7 @@ Public Class ZendevioAuditProxy
         Dim m As New ZendevioAuditModel With {
             .ZendevioAudit = Guid.NewGuid,
             .ZendevioAuditDateStamp = Date.Now,
-            .ZendevioAuditType = ZendevioAuditType.WebBrowserLogin,
+            .ZendevioAuditType = ZendevioAuditModel.ZendevioAuditTypeEnum.Login,
             .AuditDetailsXML = "",
             .IP4Address = IP4Address,
             .IP6Address = "",

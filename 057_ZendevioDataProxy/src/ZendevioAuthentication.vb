@@ -79,20 +79,20 @@ Public Class ZendevioAuthentication
     ''' The default of 15 is not below 2, so it takes the directory lookup path.
     ''' </summary>
     Public Async Function SignInAsync(ByVal isMobile As Boolean, Optional ZendevioContactRead As Zendevio.Models.ZendevioEnums.ZendevioContactReadEnum = CType(15, Zendevio.Models.ZendevioEnums.ZendevioContactReadEnum),
-                                      Optional Scopes As String() = Nothing) As Task(Of Tortenix.Core.ServerModelReplyContext(Of Models.ZendevioContactModel)) Implements IZendevioAuthentication.SignInAsync
+                                      Optional Scopes As String() = Nothing) As Task(Of Tortenix.Xperios.Core.ServerModelReplyContext(Of Models.ZendevioContactModel)) Implements IZendevioAuthentication.SignInAsync
         ' A Scopes argument of Nothing falls back to the constructor scopes.
         Return Await SignInAsync(ClientApplicationId, SignInPolicy, isMobile, AccessGroup, ZendevioContactRead,
                                  If(Scopes, AppScopes))
     End Function
 
-    Public Async Function SignOutAsync(ByVal isMobile As Boolean, ByVal ZendevioID As Guid) As Task(Of Tortenix.Core.ServerReplyContext) Implements IZendevioAuthentication.SignOutAsync
+    Public Async Function SignOutAsync(ByVal isMobile As Boolean, ByVal ZendevioID As Guid) As Task(Of Tortenix.Xperios.Core.ServerReplyContext) Implements IZendevioAuthentication.SignOutAsync
         Return Await SignOutAsync(ClientApplicationId, SignInPolicy, ZendevioID, isMobile, AccessGroup)
     End Function
 
 
     Private Async Function SignInAsync(ByVal ClientApplicationId As String, ByVal SignInPolicy As String, ByVal isMobile As Boolean, ByVal AccessGroup As String,
                                       ByVal ZendevioContactRead As Models.ZendevioEnums.ZendevioContactReadEnum,
-                                      ByVal Scopes As String()) As Task(Of Tortenix.Core.ServerModelReplyContext(Of Models.ZendevioContactModel))
+                                      ByVal Scopes As String()) As Task(Of Tortenix.Xperios.Core.ServerModelReplyContext(Of Models.ZendevioContactModel))
 
         Dim clientApp As Microsoft.Identity.Client.IPublicClientApplication = CreateClientApp(ClientApplicationId, SignInPolicy, isMobile, AccessGroup)
 
@@ -126,7 +126,7 @@ Public Class ZendevioAuthentication
                     .WithParentActivityOrWindow(ParentActivityOrWindow) _
                     .ExecuteAsync()
             Catch ex As Exception
-                Dim exceptionReturn As New Tortenix.Core.ServerModelReplyContext(Of Models.ZendevioContactModel)
+                Dim exceptionReturn As New Tortenix.Xperios.Core.ServerModelReplyContext(Of Models.ZendevioContactModel)
                 Dim MessageString As String = ""
                 ' Joins messages from the outermost exception inward, each followed by a space.
                 Do While ex IsNot Nothing
@@ -139,7 +139,7 @@ Public Class ZendevioAuthentication
         End If
 
         ' An empty reply with no token and no model when no sign-in result exists.
-        If authResult Is Nothing Then Return New Tortenix.Core.ServerModelReplyContext(Of Models.ZendevioContactModel)
+        If authResult Is Nothing Then Return New Tortenix.Xperios.Core.ServerModelReplyContext(Of Models.ZendevioContactModel)
 
         If Not (isMobile) And (Not String.IsNullOrWhiteSpace(authResult.IdToken)) Then
             TokenCacheHelper.MungeUserNameIntoCache(GetUsernameFromToken(authResult.IdToken))
@@ -149,13 +149,13 @@ Public Class ZendevioAuthentication
         ' Guid.Parse throws if UniqueId is not a GUID.
         If ZendevioContactRead < 2 Then
             Dim Contact As New Models.ZendevioContactModel() With {.ZendevioID = Guid.Parse(authResult.UniqueId)}
-            Return New Tortenix.Core.ServerModelReplyContext(Of Models.ZendevioContactModel) With {
+            Return New Tortenix.Xperios.Core.ServerModelReplyContext(Of Models.ZendevioContactModel) With {
                                      .ResultInformation = authResult.AccessToken,
                                      .Model = Contact}
         End If
 
         Dim client As New ZendevioADProxy
-        Dim reply As Tortenix.Core.ServerModelReplyContext(Of Models.ZendevioContactModel) = Await client.GetUserByIDAsync(Guid.Parse(authResult.UniqueId),
+        Dim reply As Tortenix.Xperios.Core.ServerModelReplyContext(Of Models.ZendevioContactModel) = Await client.GetUserByIDAsync(Guid.Parse(authResult.UniqueId),
                                                                                                                           ZendevioContactRead)
 
         ' The access token is put on the reply from the directory lookup.
@@ -164,9 +164,9 @@ Public Class ZendevioAuthentication
         Return reply
     End Function
 
-    Private Async Function SignOutAsync(ByVal ClientApplicationId As String, ByVal SignInPolicy As String, ByVal ZendevioID As Guid, ByVal isMobile As Boolean, ByVal AccessGroup As String) As Task(Of Tortenix.Core.ServerReplyContext)
+    Private Async Function SignOutAsync(ByVal ClientApplicationId As String, ByVal SignInPolicy As String, ByVal ZendevioID As Guid, ByVal isMobile As Boolean, ByVal AccessGroup As String) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
-        Dim ReturnContext As New Tortenix.Core.ServerReplyContext
+        Dim ReturnContext As New Tortenix.Xperios.Core.ServerReplyContext
         Dim clientApp As Microsoft.Identity.Client.IPublicClientApplication = Me.CreateClientApp(ClientApplicationId, SignInPolicy, isMobile, AccessGroup)
 
         If Not (isMobile) Then TokenCacheHelper.EnableSerialization(CType(clientApp.UserTokenCache, Microsoft.Identity.Client.TokenCache), ClientApplicationId)
@@ -189,7 +189,7 @@ Public Class ZendevioAuthentication
                 ' Only MsalException is caught; one failed removal stops the loop, and accounts
                 ' already removed stay removed.
                 ReturnContext.Success = False
-                ReturnContext.ErrorContext = New Tortenix.Core.ErrorContext(ex, "SignOut", "")
+                ReturnContext.ErrorContext = New Tortenix.Xperios.Core.ErrorContext(ex, "SignOut", "")
             End Try
         End If
         Return ReturnContext
