@@ -108,34 +108,40 @@ Public Class ActivityCategoryProxy
                                                        Take As Integer,
                                                        Optional UseMaster As Boolean = False) _
                                                        As Task(Of ServerModelListReplyContext(Of ActivityCategoryModel))
+        Dim Result As ServerModelListReplyContext(Of ActivityCategoryModel)
 
 
         Dim Params As String = String.Format("IncludeArchive={0}&Offset={1}&Take={2}",
                                              IncludeArchive, Offset, Take)
-        GetActivityCategoryListAsync = Await GetListAsync(Of ActivityCategoryModel) _
+        Result = Await GetListAsync(Of ActivityCategoryModel) _
                                 ("ActivityCategory/GetActivityCategoryListAsync", Params, UseMaster) _
                                 .ConfigureAwait(False)
+        Return Result
     End Function
 
     Public Async Function GetActivityCategoryAsync(ActivityCategory As Guid,
                                                    Optional UseMaster As Boolean = False) _
                                                    As Task(Of ServerModelReplyContext(Of ActivityCategoryModel))
+        Dim Result As ServerModelReplyContext(Of ActivityCategoryModel)
 
         Dim Params As String = String.Format("ActivityCategory={0}", ActivityCategory)
-        GetActivityCategoryAsync = Await GetAsync(Of ActivityCategoryModel) _
+        Result = Await GetAsync(Of ActivityCategoryModel) _
                                 ("ActivityCategory", Params, UseMaster) _
                                 .ConfigureAwait(False)
+        Return Result
     End Function
 
     Public Async Function UpdateActivityCategoryAsync(ActivityCategoryModel As ActivityCategoryModel,
                                                       Optional UseMaster As Boolean = False) As Task(Of ServerReplyContext)
-        UpdateActivityCategoryAsync = Await UpdateAsync(Of ActivityCategoryModel) _
+        Dim Result As ServerReplyContext
+        Result = Await UpdateAsync(Of ActivityCategoryModel) _
             ("ActivityCategory", ActivityCategoryModel, UseMaster) _
             .ConfigureAwait(False)
 
-        If UpdateActivityCategoryAsync.Success Then ActivityCategoryModel.AcceptAllChanges()
+        If Result.Success Then ActivityCategoryModel.AcceptAllChanges()
 
 
+        Return Result
     End Function
 
 #Region "Sync Route Calls"
@@ -145,6 +151,7 @@ Public Class ActivityCategoryProxy
                                                        Take As Integer,
                                                        Optional UseMasterDatabase As Boolean = False) _
                                                        As Task(Of ServerLKModelListReplyContext(Of syncActivityCategoryModel))
+        Dim Result As ServerLKModelListReplyContext(Of syncActivityCategoryModel)
 
 
         Dim validateTableReplyContext As ServerObjectReplyContext(Of Boolean)
@@ -152,7 +159,7 @@ Public Class ActivityCategoryProxy
         validateTableReplyContext = ValidateLocalTable(UseMasterDatabase)
         If validateTableReplyContext.Success Then
 
-            GetActivityCategoryToSyncAsync = Await GetToSyncAsync(Of syncActivityCategoryModel) _
+            Result = Await GetToSyncAsync(Of syncActivityCategoryModel) _
                                     ("ActivityCategory", validateTableReplyContext.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase) _
                                     .ConfigureAwait(False)
 
@@ -162,6 +169,7 @@ Public Class ActivityCategoryProxy
             Return replyContext
         End If
 
+        Return Result
     End Function
 
     Public Async Function UpdateActivityCategoryToSyncAsync(RecordInSync As Boolean,

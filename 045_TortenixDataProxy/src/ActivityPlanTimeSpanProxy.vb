@@ -21,10 +21,10 @@ Public Class ActivityPlanTimeSpanProxy
     ''' </summary>
     ''' <returns>False, the table did not exist and was created.  True the table was validated ok.</returns>
     ''' <remarks>This needs to be called prior to accessing any SQLite data</remarks>
-    Public Function ValidateLocalTable(Optional UseMasterDatabase As Boolean = False) As Tortenix.Core.ServerObjectReplyContext(Of Boolean)
+    Public Function ValidateLocalTable(Optional UseMasterDatabase As Boolean = False) As Tortenix.Xperios.Core.ServerObjectReplyContext(Of Boolean)
         ' ReplyObject stays True when the table was already validated or its stored version
         ' matched; it is set to False only when the table is created.
-        Dim oReply As New Tortenix.Core.ServerObjectReplyContext(Of Boolean) With {.ReplyObject = True}
+        Dim oReply As New Tortenix.Xperios.Core.ServerObjectReplyContext(Of Boolean) With {.ReplyObject = True}
         Dim TableName As String = "tblActivityPlanTimeSpan"
         If UseMasterDatabase Then TableName += "Master"
         ' Validation runs once per table name for the life of ValidatedObjectList, so the plain
@@ -35,12 +35,12 @@ Public Class ActivityPlanTimeSpanProxy
             ' next validation, which discards all local rows in it, including rows whose
             ' ModifiedDateTime is still set.
             Dim TableConstructVersionNo As Integer = 1
-            Dim oListReply As Tortenix.Core.ServerObjectReplyContext(Of Integer) = LocalDatabase.GetLocalObjectVersionNo(TableName)
+            Dim oListReply As Tortenix.Xperios.Core.ServerObjectReplyContext(Of Integer) = LocalDatabase.GetLocalObjectVersionNo(TableName)
             If oListReply.Success = False Then
                 oReply = oListReply.asServerObjectReplyContext(False)
                 Return oReply
             End If
-            Dim oTableExist As Tortenix.Core.ServerObjectReplyContext(Of Boolean) = LocalDatabase.TableExists(TableName)
+            Dim oTableExist As Tortenix.Xperios.Core.ServerObjectReplyContext(Of Boolean) = LocalDatabase.TableExists(TableName)
             If oTableExist.Success = False Then
                 Return oTableExist
             End If
@@ -49,7 +49,7 @@ Public Class ActivityPlanTimeSpanProxy
             ' stored.
             If oListReply.ReplyObject <> TableConstructVersionNo OrElse oTableExist.ReplyObject = False Then
                 If oTableExist.ReplyObject = True Then
-                    Dim oDropSql As Tortenix.Core.ServerReplyContext = LocalDatabase.ExecuteLocalSQL("Drop table " & TableName)
+                    Dim oDropSql As Tortenix.Xperios.Core.ServerReplyContext = LocalDatabase.ExecuteLocalSQL("Drop table " & TableName)
                     If oDropSql.Success = False Then
                         oReply.Success = False
                         oReply.ErrorContext = oDropSql.ErrorContext
@@ -148,34 +148,34 @@ Public Class ActivityPlanTimeSpanProxy
 #Region " Webserver Calls "
     Public Async Function GetActivityPlanTimeSpanListAsync(IncludeArchive As Boolean,
                                         Offset As Integer, Take As Integer,
-                                        Optional UseMaster As Boolean = False) As Task(Of Core.ServerModelListReplyContext(Of Models.ActivityPlanTimeSpanModel))
+                                        Optional UseMaster As Boolean = False) As Task(Of Xperios.Core.ServerModelListReplyContext(Of Models.ActivityPlanTimeSpanModel))
         ' Booleans format as True or False in this query string.
         Dim Params As String = String.Format("IncludeArchive={0}&Offset={1}&Take={2}", IncludeArchive, Offset, Take)
         Return Await Me.GetListAsync(Of Models.ActivityPlanTimeSpanModel)("ActivityPlanTimeSpan/GetActivityPlanTimeSpanListAsync", Params, UseMaster).ConfigureAwait(False)
     End Function
 
-    Public Async Function GetActivityPlanTimeSpanAsync(ActivityPlanTimeSpan As Guid, Optional UseMaster As Boolean = False) As Task(Of Core.ServerModelReplyContext(Of Models.ActivityPlanTimeSpanModel))
+    Public Async Function GetActivityPlanTimeSpanAsync(ActivityPlanTimeSpan As Guid, Optional UseMaster As Boolean = False) As Task(Of Xperios.Core.ServerModelReplyContext(Of Models.ActivityPlanTimeSpanModel))
         Dim Params As String = String.Format("ActivityPlanTimeSpan={0}", ActivityPlanTimeSpan)
         Return Await Me.GetAsync(Of Models.ActivityPlanTimeSpanModel)("ActivityPlanTimeSpan", Params, UseMaster).ConfigureAwait(False)
     End Function
 
-    Public Async Function GetActivityPlanTimeSpanByAcademicYearAsync(AcademicYear As Guid, Optional UseMaster As Boolean = False) As Task(Of Core.ServerModelListReplyContext(Of Models.ActivityPlanTimeSpanModel))
+    Public Async Function GetActivityPlanTimeSpanByAcademicYearAsync(AcademicYear As Guid, Optional UseMaster As Boolean = False) As Task(Of Xperios.Core.ServerModelListReplyContext(Of Models.ActivityPlanTimeSpanModel))
         Dim Params As String = String.Format("AcademicYear={0}", AcademicYear)
         Return Await Me.GetListAsync(Of Models.ActivityPlanTimeSpanModel)("ActivityPlanTimeSpan/GetActivityPlanTimeSpanByAcademicYearAsync", Params, UseMaster).ConfigureAwait(False)
     End Function
 
-    Public Async Function GetActivityPlanTimeSpanByActivityRateAsync(ActivityRate As Guid, Optional UseMaster As Boolean = False) As Task(Of Core.ServerModelListReplyContext(Of Models.ActivityPlanTimeSpanModel))
+    Public Async Function GetActivityPlanTimeSpanByActivityRateAsync(ActivityRate As Guid, Optional UseMaster As Boolean = False) As Task(Of Xperios.Core.ServerModelListReplyContext(Of Models.ActivityPlanTimeSpanModel))
         Dim Params As String = String.Format("ActivityRate={0}", ActivityRate)
         Return Await Me.GetListAsync(Of Models.ActivityPlanTimeSpanModel)("ActivityPlanTimeSpan/GetActivityPlanTimeSpanByActivityRateAsync", Params, UseMaster).ConfigureAwait(False)
     End Function
 
-    Public Async Function GetActivityPlanTimeSpanByActivityPlanAsync(ActivityPlan As Guid, Optional UseMaster As Boolean = False) As Task(Of Core.ServerModelListReplyContext(Of Models.ActivityPlanTimeSpanModel))
+    Public Async Function GetActivityPlanTimeSpanByActivityPlanAsync(ActivityPlan As Guid, Optional UseMaster As Boolean = False) As Task(Of Xperios.Core.ServerModelListReplyContext(Of Models.ActivityPlanTimeSpanModel))
         Dim Params As String = String.Format("ActivityPlan={0}", ActivityPlan)
         Return Await Me.GetListAsync(Of Models.ActivityPlanTimeSpanModel)("ActivityPlanTimeSpan/GetActivityPlanTimeSpanByActivityPlanAsync", Params, UseMaster).ConfigureAwait(False)
     End Function
 
-    Public Async Function UpdateActivityPlanTimeSpanAsync(ActivityPlanTimeSpanModel As Models.ActivityPlanTimeSpanModel, Optional UseMaster As Boolean = False) As Task(Of Core.ServerReplyContext)
-        Dim oReply As Tortenix.Core.ServerReplyContext = Await Me.UpdateAsync(Of Models.ActivityPlanTimeSpanModel)("ActivityPlanTimeSpan", ActivityPlanTimeSpanModel, UseMaster).ConfigureAwait(False)
+    Public Async Function UpdateActivityPlanTimeSpanAsync(ActivityPlanTimeSpanModel As Models.ActivityPlanTimeSpanModel, Optional UseMaster As Boolean = False) As Task(Of Xperios.Core.ServerReplyContext)
+        Dim oReply As Tortenix.Xperios.Core.ServerReplyContext = Await Me.UpdateAsync(Of Models.ActivityPlanTimeSpanModel)("ActivityPlanTimeSpan", ActivityPlanTimeSpanModel, UseMaster).ConfigureAwait(False)
         ' Changes are accepted only after the server reports success, so a failed update leaves
         ' the model marked as changed for a later retry.
         If oReply.Success = True Then ActivityPlanTimeSpanModel.AcceptAllChanges()
@@ -186,13 +186,13 @@ Public Class ActivityPlanTimeSpanProxy
     ''' This method updates a list of ActivityPlanTimeSpan.  Note:  Only with changes are sent to the server for updating.
     ''' </summary>
     Public Async Function UpdateActivityPlanTimeSpanListAsync(ActivityPlanTimeSpanModels As List(Of Models.ActivityPlanTimeSpanModel),
-                                                         Optional UseMaster As Boolean = False) As Task(Of Core.ServerReplyContext)
+                                                         Optional UseMaster As Boolean = False) As Task(Of Xperios.Core.ServerReplyContext)
         ' An empty input list returns a new default reply without calling the server.
         If ActivityPlanTimeSpanModels.Count > 0 Then
             ' Only added, modified or deleted models are sent. If none has changes, an empty list
             ' is still passed to UpdateListAsync.
             Dim oList As List(Of Models.ActivityPlanTimeSpanModel) = ActivityPlanTimeSpanModels.Where(Function(m) m.IsAddedOrModified Or m.IsDeleted).ToList
-            Dim oReply As Tortenix.Core.ServerReplyContext = Await Me.UpdateListAsync(Of Models.ActivityPlanTimeSpanModel)("ActivityPlanTimeSpan", oList, UseMaster).ConfigureAwait(False)
+            Dim oReply As Tortenix.Xperios.Core.ServerReplyContext = Await Me.UpdateListAsync(Of Models.ActivityPlanTimeSpanModel)("ActivityPlanTimeSpan", oList, UseMaster).ConfigureAwait(False)
             If oReply.Success = True Then
                 ' Only the models that were actually sent have their changes accepted.
                 For Each oModel In oList
@@ -201,7 +201,7 @@ Public Class ActivityPlanTimeSpanProxy
             End If
             Return oReply
         End If
-        Return New Core.ServerReplyContext
+        Return New Xperios.Core.ServerReplyContext
     End Function
 
 #End Region
@@ -215,7 +215,7 @@ Public Class ActivityPlanTimeSpanProxy
                                                              As Task(Of Tortenix.Models.ServerLKModelListReplyContext(Of Tortenix.Models.syncActivityPlanTimeSpanModel))
         ' The local table is validated first. Its ReplyObject, which is False when the table was
         ' just created, is passed on to GetToSyncAsync.
-        Dim oReply As Tortenix.Core.ServerObjectReplyContext(Of Boolean) = Me.ValidateLocalTable(UseMasterDatabase)
+        Dim oReply As Tortenix.Xperios.Core.ServerObjectReplyContext(Of Boolean) = Me.ValidateLocalTable(UseMasterDatabase)
         If oReply.Success = True Then
             Return Await Me.GetToSyncAsync(Of Tortenix.Models.syncActivityPlanTimeSpanModel)("ActivityPlanTimeSpan",
                                                                                             oReply.ReplyObject,
@@ -231,7 +231,7 @@ Public Class ActivityPlanTimeSpanProxy
 
     Public Async Function UpdateActivityPlanTimeSpanToSyncAsync(RecordInSync As Boolean,
                                                               syncActivityPlanTimeSpanModel As Models.syncActivityPlanTimeSpanModel,
-                                                              Optional UseMasterDatabase As Boolean = False) As Task(Of Core.ServerReplyContext)
+                                                              Optional UseMasterDatabase As Boolean = False) As Task(Of Xperios.Core.ServerReplyContext)
         ' This wraps a single model in a list so that single and list updates follow one code
         ' path.
         Return Await Me.UpdateActivityPlanTimeSpanListToSyncAsync(RecordInSync, New List(Of Models.syncActivityPlanTimeSpanModel) From {syncActivityPlanTimeSpanModel}, UseMasterDatabase)
@@ -239,8 +239,8 @@ Public Class ActivityPlanTimeSpanProxy
 
     Public Async Function UpdateActivityPlanTimeSpanListToSyncAsync(RecordInSync As Boolean,
                                                               syncActivityPlanTimeSpanModels As List(Of Models.syncActivityPlanTimeSpanModel),
-                                                              Optional UseMasterDatabase As Boolean = False) As Task(Of Core.ServerReplyContext)
-        Dim oDBReply As Core.ServerObjectReplyContext(Of Boolean) = Me.ValidateLocalTable(UseMasterDatabase)
+                                                              Optional UseMasterDatabase As Boolean = False) As Task(Of Xperios.Core.ServerReplyContext)
+        Dim oDBReply As Xperios.Core.ServerObjectReplyContext(Of Boolean) = Me.ValidateLocalTable(UseMasterDatabase)
         If oDBReply.Success = False Then
             Return oDBReply.ToServerReplyContext
         End If
@@ -259,7 +259,7 @@ Public Class ActivityPlanTimeSpanProxy
         Dim cmdInsert As New Microsoft.Data.Sqlite.SqliteCommand("Insert into " & TableName & "([ActivityPlanTimeSpan],[ActivityPlan],[AcademicYear],[ActivityRate],[Discount],[InvoicedAmount],[OrderNo],[Summary],[Status],[ConfirmedDate],[ModifiedDateTime],[LastSyncDateTime],[RecordDeleted]) " &
                         "values (@ActivityPlanTimeSpan,@ActivityPlan,@AcademicYear,@ActivityRate,@Discount,@InvoicedAmount,@OrderNo,@Summary,@Status,@ConfirmedDate,@ModifiedDateTime,@LastSyncDateTime,0)", LocalDatabase.LocalDatabaseConnection)
         cmdInsert.CommandType = CommandType.Text
-        Dim oReply As New Core.ServerReplyContext
+        Dim oReply As New Xperios.Core.ServerReplyContext
 
         Try
             For Each oItem As Tortenix.Models.syncActivityPlanTimeSpanModel In syncActivityPlanTimeSpanModels
@@ -364,15 +364,15 @@ Public Class ActivityPlanTimeSpanProxy
 
     Public Async Function DeleteActivityPlanTimeSpanToSyncAsync(RecordInSync As Boolean,
                                                                     ActivityPlanTimeSpan As Guid,
-                                                                    Optional UseMasterDatabase As Boolean = False) As Task(Of Core.ServerReplyContext)
-        Dim oDBReply As Core.ServerObjectReplyContext(Of Boolean) = Me.ValidateLocalTable(UseMasterDatabase)
+                                                                    Optional UseMasterDatabase As Boolean = False) As Task(Of Xperios.Core.ServerReplyContext)
+        Dim oDBReply As Xperios.Core.ServerObjectReplyContext(Of Boolean) = Me.ValidateLocalTable(UseMasterDatabase)
         If oDBReply.Success = False Then
             Return oDBReply.ToServerReplyContext
         End If
         Dim TableName As String = "tblActivityPlanTimeSpan"
         If UseMasterDatabase Then TableName += "Master"
 
-        Dim oReply As New Core.ServerReplyContext
+        Dim oReply As New Xperios.Core.ServerReplyContext
         ' When RecordInSync is True the row is removed outright. Otherwise it is only flagged with
         ' RecordDeleted = 1, which hides it from every lookup while keeping it in the table.
         If RecordInSync = True Then
@@ -411,8 +411,8 @@ Public Class ActivityPlanTimeSpanProxy
 
     Public Async Function DeleteActivityPlanTimeSpanListToSyncAsync(RecordInSync As Boolean,
                                                                     syncActivityPlanTimeSpanGuids As List(Of Guid),
-                                                                    Optional UseMasterDatabase As Boolean = False) As Task(Of Core.ServerReplyContext)
-        Dim oDBReply As Core.ServerObjectReplyContext(Of Boolean) = Me.ValidateLocalTable(UseMasterDatabase)
+                                                                    Optional UseMasterDatabase As Boolean = False) As Task(Of Xperios.Core.ServerReplyContext)
+        Dim oDBReply As Xperios.Core.ServerObjectReplyContext(Of Boolean) = Me.ValidateLocalTable(UseMasterDatabase)
         If oDBReply.Success = False Then
             Return oDBReply.ToServerReplyContext
         End If
@@ -427,7 +427,7 @@ Public Class ActivityPlanTimeSpanProxy
             Ids += "'" & oItem.ToString & "'"
         Next
 
-        Dim oReply As New Core.ServerReplyContext
+        Dim oReply As New Xperios.Core.ServerReplyContext
         ' This follows the same rule as the single delete: in sync removes rows, otherwise flags
         ' them RecordDeleted = 1.
         If RecordInSync = True Then
@@ -466,7 +466,7 @@ Public Class ActivityPlanTimeSpanProxy
 
     Public Async Function ActivityPlanTimeSpanLookupAsync(Optional Predicate As String = "", Optional UseMasterDatabase As Boolean = False) As Task(Of Models.ServerLKModelListReplyContext(Of Models.LKActivityPlanTimeSpanModel))
         Dim oResponse As New Models.ServerLKModelListReplyContext(Of Models.LKActivityPlanTimeSpanModel)
-        Dim oReply As Tortenix.Core.ServerObjectReplyContext(Of Boolean) = Me.ValidateLocalTable(UseMasterDatabase)
+        Dim oReply As Tortenix.Xperios.Core.ServerObjectReplyContext(Of Boolean) = Me.ValidateLocalTable(UseMasterDatabase)
         Dim TableName As String = "tblActivityPlanTimeSpan"
         If UseMasterDatabase Then TableName += "Master"
         If oReply.Success = True Then
@@ -511,7 +511,7 @@ Public Class ActivityPlanTimeSpanProxy
 
     Public Async Function ActivityPlanTimeSpanLookupItemAsync(ID As Guid,
                                                         Optional UseMasterDatabase As Boolean = False) As Task(Of Models.ServerLKModelReplyContext(Of Models.LKActivityPlanTimeSpanModel))
-        Dim oReply As Tortenix.Core.ServerObjectReplyContext(Of Boolean) = Me.ValidateLocalTable(UseMasterDatabase)
+        Dim oReply As Tortenix.Xperios.Core.ServerObjectReplyContext(Of Boolean) = Me.ValidateLocalTable(UseMasterDatabase)
         If oReply.Success = False Then Return oReply.ToServerReplyContext
         Dim TableName As String = "tblActivityPlanTimeSpan"
         If UseMasterDatabase Then TableName += "Master"
@@ -538,9 +538,9 @@ Public Class ActivityPlanTimeSpanProxy
     End Function
 
     Public Async Function ActivityPlanTimeSpanLookupByAcademicYearAsync(AcademicYear As Guid,
-                                                                        Optional UseMasterDatabase As Boolean = False) As Task(Of Core.ServerModelListReplyContext(Of Models.LKActivityPlanTimeSpanModel))
-        Dim oResponse As New Core.ServerModelListReplyContext(Of Models.LKActivityPlanTimeSpanModel)
-        Dim oReply As Tortenix.Core.ServerObjectReplyContext(Of Boolean) = Me.ValidateLocalTable(UseMasterDatabase)
+                                                                        Optional UseMasterDatabase As Boolean = False) As Task(Of Xperios.Core.ServerModelListReplyContext(Of Models.LKActivityPlanTimeSpanModel))
+        Dim oResponse As New Xperios.Core.ServerModelListReplyContext(Of Models.LKActivityPlanTimeSpanModel)
+        Dim oReply As Tortenix.Xperios.Core.ServerObjectReplyContext(Of Boolean) = Me.ValidateLocalTable(UseMasterDatabase)
         Dim TableName As String = "tblActivityPlanTimeSpan"
         If UseMasterDatabase Then TableName += "Master"
         If oReply.Success = False Then
@@ -573,9 +573,9 @@ Public Class ActivityPlanTimeSpanProxy
     End Function
 
     Public Async Function ActivityPlanTimeSpanLookupByActivityRateAsync(ActivityRate As Guid,
-                                                                        Optional UseMasterDatabase As Boolean = False) As Task(Of Core.ServerModelListReplyContext(Of Models.LKActivityPlanTimeSpanModel))
-        Dim oResponse As New Core.ServerModelListReplyContext(Of Models.LKActivityPlanTimeSpanModel)
-        Dim oReply As Tortenix.Core.ServerObjectReplyContext(Of Boolean) = Me.ValidateLocalTable(UseMasterDatabase)
+                                                                        Optional UseMasterDatabase As Boolean = False) As Task(Of Xperios.Core.ServerModelListReplyContext(Of Models.LKActivityPlanTimeSpanModel))
+        Dim oResponse As New Xperios.Core.ServerModelListReplyContext(Of Models.LKActivityPlanTimeSpanModel)
+        Dim oReply As Tortenix.Xperios.Core.ServerObjectReplyContext(Of Boolean) = Me.ValidateLocalTable(UseMasterDatabase)
         Dim TableName As String = "tblActivityPlanTimeSpan"
         If UseMasterDatabase Then TableName += "Master"
         If oReply.Success = False Then
@@ -605,9 +605,9 @@ Public Class ActivityPlanTimeSpanProxy
         Return oResponse
     End Function
 
-    Public Async Function ActivityPlanTimeSpanLookupByActivityPlanAsync(ActivityPlan As Guid, Optional UseMasterDatabase As Boolean = False) As Task(Of Core.ServerModelListReplyContext(Of Models.LKActivityPlanTimeSpanModel))
-        Dim oResponse As New Core.ServerModelListReplyContext(Of Models.LKActivityPlanTimeSpanModel)
-        Dim oReply As Tortenix.Core.ServerObjectReplyContext(Of Boolean) = Me.ValidateLocalTable(UseMasterDatabase)
+    Public Async Function ActivityPlanTimeSpanLookupByActivityPlanAsync(ActivityPlan As Guid, Optional UseMasterDatabase As Boolean = False) As Task(Of Xperios.Core.ServerModelListReplyContext(Of Models.LKActivityPlanTimeSpanModel))
+        Dim oResponse As New Xperios.Core.ServerModelListReplyContext(Of Models.LKActivityPlanTimeSpanModel)
+        Dim oReply As Tortenix.Xperios.Core.ServerObjectReplyContext(Of Boolean) = Me.ValidateLocalTable(UseMasterDatabase)
         Dim TableName As String = "tblActivityPlanTimeSpan"
         If UseMasterDatabase Then TableName += "Master"
         If oReply.Success = False Then

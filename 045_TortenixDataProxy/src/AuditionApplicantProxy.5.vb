@@ -1,11 +1,11 @@
 Partial Public Class AuditionApplicantProxy
     Inherits TortenixBaseProxy
 
-    Public Async Function UpdateAuditionApplicantListAsync(AuditionApplicantModels As List(Of Models.AuditionApplicantModel), Optional UseMaster As Boolean = False) As Task(Of Core.ServerReplyContext)
+    Public Async Function UpdateAuditionApplicantListAsync(AuditionApplicantModels As List(Of Xperios.Models.AuditionApplicantModel), Optional UseMaster As Boolean = False) As Task(Of Xperios.Core.ServerReplyContext)
         If AuditionApplicantModels.Count > 0 Then
             ' Unchanged records are dropped here; if none remain, an empty list is still passed
             ' on.
-            Dim ModelsToUpdate As List(Of Models.AuditionApplicantModel) = AuditionApplicantModels.Where(Function(m) m.IsAddedOrModified Or m.IsDeleted).ToList
+            Dim ModelsToUpdate As List(Of Xperios.Models.AuditionApplicantModel) = AuditionApplicantModels.Where(Function(m) m.IsAddedOrModified Or m.IsDeleted).ToList
             Dim Reply = Await UpdateListAsync("AuditionApplicant", ModelsToUpdate, UseMaster).ConfigureAwait(False)
             If Reply.Success Then
                 ' Changes are accepted only after a successful reply, so on failure the models
@@ -19,11 +19,11 @@ Partial Public Class AuditionApplicantProxy
         Else
             ' An empty input list returns a new reply without calling UpdateListAsync; a Nothing
             ' list throws on Count.
-            Return New Core.ServerReplyContext
+            Return New Xperios.Core.ServerReplyContext
         End If
     End Function
     Public Async Function GetAuditionApplicantToSyncAsync(LastSyncDateTime As Date, Offset As Integer, Take As Integer, Optional UseMasterDatabase As Boolean = False) As Task(Of Models.ServerLKModelListReplyContext(Of Models.syncAuditionApplicantModel))
-        Dim LocalTableReply As Core.ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
+        Dim LocalTableReply As Xperios.Core.ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
         If LocalTableReply.Success Then
             Return Await GetToSyncAsync(Of Models.syncAuditionApplicantModel)("AuditionApplicant", LocalTableReply.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
         Else
@@ -34,7 +34,7 @@ Partial Public Class AuditionApplicantProxy
             Return ReturnValue
         End If
     End Function
-    Public Async Function UpdateAuditionApplicantToSyncAsync(RecordInSync As Boolean, syncAuditionApplicantModel As Models.syncAuditionApplicantModel, Optional UseMasterDatabase As Boolean = False) As Task(Of Core.ServerReplyContext)
+    Public Async Function UpdateAuditionApplicantToSyncAsync(RecordInSync As Boolean, syncAuditionApplicantModel As Models.syncAuditionApplicantModel, Optional UseMasterDatabase As Boolean = False) As Task(Of Xperios.Core.ServerReplyContext)
         Dim ReturnValue = Await UpdateAuditionApplicantListToSyncAsync(RecordInSync, New List(Of Models.syncAuditionApplicantModel) From {syncAuditionApplicantModel}, UseMasterDatabase)
         Return ReturnValue
     End Function

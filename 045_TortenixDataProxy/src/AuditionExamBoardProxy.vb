@@ -10,9 +10,9 @@ Public Class AuditionExamBoardProxy
 
 #Region "Local Database Change"
 
-    Public Function ValidateLocalTable(Optional UseMasterDatabase As Boolean = False) As Core.ServerObjectReplyContext(Of Boolean)
+    Public Function ValidateLocalTable(Optional UseMasterDatabase As Boolean = False) As Xperios.Core.ServerObjectReplyContext(Of Boolean)
         'Set return model.
-        Dim rm As New Core.ServerObjectReplyContext(Of Boolean) With {.ReplyObject = True}
+        Dim rm As New Xperios.Core.ServerObjectReplyContext(Of Boolean) With {.ReplyObject = True}
 
         'Set the table name.
         Dim LocalTableName As String = "tblAuditionExamBoard"
@@ -25,15 +25,15 @@ Public Class AuditionExamBoardProxy
 
         'Exit if current version.
         Dim localvn As Integer = 1
-        Dim LocalVersionNo As Core.ServerObjectReplyContext(Of Integer) = LocalDatabase.GetLocalObjectVersionNo(LocalTableName)
+        Dim LocalVersionNo As Xperios.Core.ServerObjectReplyContext(Of Integer) = LocalDatabase.GetLocalObjectVersionNo(LocalTableName)
         If Not LocalVersionNo.Success Then Return LocalVersionNo.asServerObjectReplyContext(Of Boolean)(False)
-        Dim TableExists As Core.ServerObjectReplyContext(Of Boolean) = LocalDatabase.TableExists(LocalTableName)
+        Dim TableExists As Xperios.Core.ServerObjectReplyContext(Of Boolean) = LocalDatabase.TableExists(LocalTableName)
         If Not TableExists.Success Then Return TableExists
 
         If LocalVersionNo.ReplyObject <> localvn OrElse Not TableExists.ReplyObject Then
             'Drop existing.
             If TableExists.ReplyObject Then
-                Dim sr As Core.ServerReplyContext = LocalDatabase.ExecuteLocalSQL("Drop table " & LocalTableName & "")
+                Dim sr As Xperios.Core.ServerReplyContext = LocalDatabase.ExecuteLocalSQL("Drop table " & LocalTableName & "")
                 If Not sr.Success Then
                     rm.Success = False
                     rm.ErrorContext = sr.ErrorContext
@@ -92,38 +92,38 @@ Public Class AuditionExamBoardProxy
 
 #Region "Web Server Update"
 
-    Public Async Function GetAuditionExamBoardListAsync(ByVal IncludeArchive As Boolean, ByVal Offset As Int32, ByVal Take As Int32, Optional ByVal UseMaster As Boolean = False) As Task(Of Core.ServerModelListReplyContext(Of Models.AuditionExamBoardModel))
+    Public Async Function GetAuditionExamBoardListAsync(ByVal IncludeArchive As Boolean, ByVal Offset As Int32, ByVal Take As Int32, Optional ByVal UseMaster As Boolean = False) As Task(Of Xperios.Core.ServerModelListReplyContext(Of Models.AuditionExamBoardModel))
         Dim Args As String = $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}"
         Return Await Me.GetListAsync(Of Models.AuditionExamBoardModel)("AuditionExamBoard/GetAuditionExamBoardListAsync", Args, UseMaster).ConfigureAwait(False)
     End Function
 
-    Public Async Function GetAuditionExamBoardAsync(ByVal AuditionExamBoard As Guid, Optional ByVal UseMaster As Boolean = False) As Task(Of Core.ServerModelReplyContext(Of Models.AuditionExamBoardModel))
+    Public Async Function GetAuditionExamBoardAsync(ByVal AuditionExamBoard As Guid, Optional ByVal UseMaster As Boolean = False) As Task(Of Xperios.Core.ServerModelReplyContext(Of Models.AuditionExamBoardModel))
         Dim Args As String = $"AuditionExamBoard={AuditionExamBoard.ToString}"
         Return Await Me.GetAsync(Of Models.AuditionExamBoardModel)("AuditionExamBoard", Args, UseMaster).ConfigureAwait(False)
     End Function
 
-    Public Async Function GetAuditionExamBoardByExamBoardAsync(ByVal ExamBoard As Guid, Optional ByVal UseMaster As Boolean = False) As Task(Of Core.ServerModelListReplyContext(Of Models.AuditionExamBoardModel))
+    Public Async Function GetAuditionExamBoardByExamBoardAsync(ByVal ExamBoard As Guid, Optional ByVal UseMaster As Boolean = False) As Task(Of Xperios.Core.ServerModelListReplyContext(Of Models.AuditionExamBoardModel))
         Dim Args As String = $"ExamBoard={ExamBoard.ToString}"
         Return Await Me.GetListAsync(Of Models.AuditionExamBoardModel)("AuditionExamBoard/GetAuditionExamBoardByExamBoardAsync", Args, UseMaster).ConfigureAwait(False)
     End Function
 
-    Public Async Function GetAuditionExamBoardByAuditionAsync(ByVal Audition As Guid, Optional ByVal UseMaster As Boolean = False) As Task(Of Core.ServerModelListReplyContext(Of Models.AuditionExamBoardModel))
+    Public Async Function GetAuditionExamBoardByAuditionAsync(ByVal Audition As Guid, Optional ByVal UseMaster As Boolean = False) As Task(Of Xperios.Core.ServerModelListReplyContext(Of Models.AuditionExamBoardModel))
         Dim Args As String = $"Audition={Audition.ToString}"
         Return Await Me.GetListAsync(Of Models.AuditionExamBoardModel)("AuditionExamBoard/GetAuditionExamBoardByAuditionAsync", Args, UseMaster).ConfigureAwait(False)
     End Function
 
-    Public Async Function UpdateAuditionExamBoardAsync(ByVal AuditionExamBoardModel As Models.AuditionExamBoardModel, Optional ByVal UseMaster As Boolean = False) As Task(Of Core.ServerReplyContext)
-        Dim rm As Core.ServerReplyContext = Await Me.UpdateAsync(Of Models.AuditionExamBoardModel)("AuditionExamBoard", AuditionExamBoardModel, UseMaster).ConfigureAwait(False)
+    Public Async Function UpdateAuditionExamBoardAsync(ByVal AuditionExamBoardModel As Models.AuditionExamBoardModel, Optional ByVal UseMaster As Boolean = False) As Task(Of Xperios.Core.ServerReplyContext)
+        Dim rm As Xperios.Core.ServerReplyContext = Await Me.UpdateAsync(Of Models.AuditionExamBoardModel)("AuditionExamBoard", AuditionExamBoardModel, UseMaster).ConfigureAwait(False)
         If rm.Success Then
             AuditionExamBoardModel.AcceptAllChanges()
         End If
         Return rm
     End Function
 
-    Public Async Function UpdateAuditionExamBoardListAsync(ByVal AuditionExamBoardModels As List(Of Models.AuditionExamBoardModel), Optional ByVal UseMaster As Boolean = False) As Task(Of Core.ServerReplyContext)
+    Public Async Function UpdateAuditionExamBoardListAsync(ByVal AuditionExamBoardModels As List(Of Models.AuditionExamBoardModel), Optional ByVal UseMaster As Boolean = False) As Task(Of Xperios.Core.ServerReplyContext)
         If AuditionExamBoardModels.Count > 0 Then
             Dim SendModels As List(Of Models.AuditionExamBoardModel) = AuditionExamBoardModels.Where(Function(m) m.IsAddedOrModified() Or m.IsDeleted()).ToList()
-            Dim rm As Core.ServerReplyContext = Await Me.UpdateListAsync(Of Models.AuditionExamBoardModel)("AuditionExamBoard", SendModels, UseMaster)
+            Dim rm As Xperios.Core.ServerReplyContext = Await Me.UpdateListAsync(Of Models.AuditionExamBoardModel)("AuditionExamBoard", SendModels, UseMaster)
             If rm.Success Then
                 For Each Model In AuditionExamBoardModels
                     Model.AcceptAllChanges()
@@ -131,7 +131,7 @@ Public Class AuditionExamBoardProxy
             End If
             Return rm
         Else
-            Return New Core.ServerReplyContext
+            Return New Xperios.Core.ServerReplyContext
         End If
     End Function
 
@@ -140,7 +140,7 @@ Public Class AuditionExamBoardProxy
 #Region "Client Server Sync"
 
     Public Async Function GetAuditionExamBoardToSyncAsync(ByVal LastSyncDateTime As Date, ByVal Offset As Int32, ByVal Take As Int32, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of Models.ServerLKModelListReplyContext(Of Models.syncAuditionExamBoardModel))
-        Dim vtt As Core.ServerObjectReplyContext(Of Boolean) = Me.ValidateLocalTable(UseMasterDatabase)
+        Dim vtt As Xperios.Core.ServerObjectReplyContext(Of Boolean) = Me.ValidateLocalTable(UseMasterDatabase)
         If vtt.Success Then
             Return Await Me.GetToSyncAsync(Of Models.syncAuditionExamBoardModel)("AuditionExamBoard", vtt.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
         Else
@@ -150,11 +150,11 @@ Public Class AuditionExamBoardProxy
         End If
     End Function
 
-    Public Async Function UpdateAuditionExamBoardToSyncAsync(ByVal RecordInSync As Boolean, ByVal syncAuditionExamBoardModel As Models.syncAuditionExamBoardModel, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of Core.ServerReplyContext)
+    Public Async Function UpdateAuditionExamBoardToSyncAsync(ByVal RecordInSync As Boolean, ByVal syncAuditionExamBoardModel As Models.syncAuditionExamBoardModel, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of Xperios.Core.ServerReplyContext)
         Return Await Me.UpdateAuditionExamBoardListToSyncAsync(RecordInSync, New List(Of Models.syncAuditionExamBoardModel) From {syncAuditionExamBoardModel}, UseMasterDatabase)
     End Function
 
-    Public Async Function UpdateAuditionExamBoardListToSyncAsync(ByVal RecordInSync As Boolean, ByVal syncAuditionExamBoardModels As List(Of Models.syncAuditionExamBoardModel), Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of Core.ServerReplyContext)
+    Public Async Function UpdateAuditionExamBoardListToSyncAsync(ByVal RecordInSync As Boolean, ByVal syncAuditionExamBoardModels As List(Of Models.syncAuditionExamBoardModel), Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of Xperios.Core.ServerReplyContext)
         'Set tablename and check table.
         Dim vrc = Me.ValidateLocalTable(UseMasterDatabase)
         If Not vrc.Success Then
@@ -175,7 +175,7 @@ Public Class AuditionExamBoardProxy
         Dim insc As New Microsoft.Data.Sqlite.SqliteCommand("Insert into " & TableName & "([AuditionExamBoard],[Audition],[ExamBoard],[ModifiedDateTime],[LastSyncDateTime],[RecordDeleted]) values (@AuditionExamBoard,@Audition,@ExamBoard,@ModifiedDateTime,@LastSyncDateTime,0)", LocalDatabase.LocalDatabaseConnection)
         insc.CommandType = CommandType.Text
 
-        Dim rm As New Core.ServerReplyContext
+        Dim rm As New Xperios.Core.ServerReplyContext
         Try
             For Each syncAuditionExamBoardModel In syncAuditionExamBoardModels
                 Dim InDatabase As Boolean = False
@@ -232,9 +232,9 @@ Public Class AuditionExamBoardProxy
         Return rm
     End Function
 
-    Public Async Function DeleteAuditionExamBoardToSyncAsync(ByVal RecordInSync As Boolean, ByVal AuditionExamBoard As Guid, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of Core.ServerReplyContext)
+    Public Async Function DeleteAuditionExamBoardToSyncAsync(ByVal RecordInSync As Boolean, ByVal AuditionExamBoard As Guid, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of Xperios.Core.ServerReplyContext)
 
-        Dim vtt As Core.ServerObjectReplyContext(Of Boolean) = Me.ValidateLocalTable(UseMasterDatabase)
+        Dim vtt As Xperios.Core.ServerObjectReplyContext(Of Boolean) = Me.ValidateLocalTable(UseMasterDatabase)
         If Not vtt.Success Then Return vtt.ToServerReplyContext
 
         'Get the table name.
@@ -244,7 +244,7 @@ Public Class AuditionExamBoardProxy
         End If
 
         'create the replycontext.
-        Dim rm As New Core.ServerReplyContext
+        Dim rm As New Xperios.Core.ServerReplyContext
 
         'Create the delete model.
         If RecordInSync Then
@@ -278,7 +278,7 @@ Public Class AuditionExamBoardProxy
         Return rm
     End Function
 
-    Public Async Function DeleteAuditionExamBoardListToSyncAsync(ByVal RecordInSync As Boolean, ByVal syncAuditionExamBoardGuids As List(Of Guid), Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of Core.ServerReplyContext)
+    Public Async Function DeleteAuditionExamBoardListToSyncAsync(ByVal RecordInSync As Boolean, ByVal syncAuditionExamBoardGuids As List(Of Guid), Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of Xperios.Core.ServerReplyContext)
 
         'Set tablename and check table.
         Dim vrc = Me.ValidateLocalTable(UseMasterDatabase)
@@ -302,7 +302,7 @@ Public Class AuditionExamBoardProxy
         Next
 
         'create the replycontext.
-        Dim rm As New Core.ServerReplyContext
+        Dim rm As New Xperios.Core.ServerReplyContext
 
         'Create the delete statement for removing the records.
         If RecordInSync Then
@@ -418,8 +418,8 @@ Public Class AuditionExamBoardProxy
         Return rm
     End Function
 
-    Public Async Function AuditionExamBoardLookupByExamBoardAsync(ByVal ExamBoard As Guid, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of Core.ServerModelListReplyContext(Of Models.LKAuditionExamBoardModel))
-        Dim rm As New Core.ServerModelListReplyContext(Of Models.LKAuditionExamBoardModel)
+    Public Async Function AuditionExamBoardLookupByExamBoardAsync(ByVal ExamBoard As Guid, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of Xperios.Core.ServerModelListReplyContext(Of Models.LKAuditionExamBoardModel))
+        Dim rm As New Xperios.Core.ServerModelListReplyContext(Of Models.LKAuditionExamBoardModel)
 
         'check the local database.
         Dim vtt = Me.ValidateLocalTable(UseMasterDatabase)
@@ -462,8 +462,8 @@ Public Class AuditionExamBoardProxy
         Return rm
     End Function
 
-    Public Async Function AuditionExamBoardLookupByAuditionAsync(ByVal Audition As Guid, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of Core.ServerModelListReplyContext(Of Models.LKAuditionExamBoardModel))
-        Dim rm As New Core.ServerModelListReplyContext(Of Models.LKAuditionExamBoardModel)
+    Public Async Function AuditionExamBoardLookupByAuditionAsync(ByVal Audition As Guid, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of Xperios.Core.ServerModelListReplyContext(Of Models.LKAuditionExamBoardModel))
+        Dim rm As New Xperios.Core.ServerModelListReplyContext(Of Models.LKAuditionExamBoardModel)
 
         'check the local database.
         Dim vtt = Me.ValidateLocalTable(UseMasterDatabase)

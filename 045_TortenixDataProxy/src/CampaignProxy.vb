@@ -16,9 +16,9 @@ Public Class CampaignProxy
 
 #Region "Validate Local Table"
 
-  Function ValidateLocalTable(Optional ByVal UseMasterDatabase As Boolean = False) As Core.ServerObjectReplyContext(Of Boolean)
+  Function ValidateLocalTable(Optional ByVal UseMasterDatabase As Boolean = False) As Xperios.Core.ServerObjectReplyContext(Of Boolean)
 
-    Dim scrc As New Core.ServerObjectReplyContext(Of Boolean) With {.ReplyObject = True}
+    Dim scrc As New Xperios.Core.ServerObjectReplyContext(Of Boolean) With {.ReplyObject = True}
 
     Dim LocalTableName As String = "tblCampaign"
     If UseMasterDatabase = True Then
@@ -29,13 +29,13 @@ Public Class CampaignProxy
 
       Dim iVersionNo As Integer = 2
 
-      Dim vnc As Core.ServerObjectReplyContext(Of Integer) = LocalDatabase.GetLocalObjectVersionNo(LocalTableName)
+      Dim vnc As Xperios.Core.ServerObjectReplyContext(Of Integer) = LocalDatabase.GetLocalObjectVersionNo(LocalTableName)
       If vnc.Success = False Then
         scrc = vnc.asServerObjectReplyContext(Of Boolean)(False)
         Return scrc
       End If
 
-      Dim tec As Core.ServerObjectReplyContext(Of Boolean) = LocalDatabase.TableExists(LocalTableName)
+      Dim tec As Xperios.Core.ServerObjectReplyContext(Of Boolean) = LocalDatabase.TableExists(LocalTableName)
       If tec.Success = False Then
         Return tec
       End If
@@ -43,7 +43,7 @@ Public Class CampaignProxy
       If vnc.ReplyObject <> iVersionNo OrElse tec.ReplyObject = False Then
 
         If tec.ReplyObject = True Then
-          Dim src As Core.ServerReplyContext = LocalDatabase.ExecuteLocalSQL("Drop table " & LocalTableName & "")
+          Dim src As Xperios.Core.ServerReplyContext = LocalDatabase.ExecuteLocalSQL("Drop table " & LocalTableName & "")
           If src.Success = False Then
             scrc.Success = False
             scrc.ErrorContext = src.ErrorContext
@@ -60,7 +60,7 @@ Public Class CampaignProxy
         oSB.AppendLine("  [RecordDeleted] [boolean] NOT NULL, ")
         oSB.AppendLine("  [ModifiedDateTime] [datetime] NULL, ")
         oSB.AppendLine("  [LastSyncDateTime] [datetime] NULL)")
-        Dim src3 As Core.ServerReplyContext = LocalDatabase.ExecuteLocalSQL(oSB.ToString)
+        Dim src3 As Xperios.Core.ServerReplyContext = LocalDatabase.ExecuteLocalSQL(oSB.ToString)
 
         If vnc.ReplyObject = -1 Then
           LocalDatabase.ExecuteLocalSQL("Insert into tblSyncTables values ('" & LocalTableName & "',2)")
@@ -103,12 +103,12 @@ Public Class CampaignProxy
 
 #Region "Retrieval"
 
-  Public Async Function GetCampaignListAsync(ByVal IncludeArchive As Boolean, ByVal Offset As Integer, ByVal Take As Integer, Optional ByVal UseMaster As Boolean = False) As Task(Of Core.ServerModelListReplyContext(Of Models.CampaignModel))
+  Public Async Function GetCampaignListAsync(ByVal IncludeArchive As Boolean, ByVal Offset As Integer, ByVal Take As Integer, Optional ByVal UseMaster As Boolean = False) As Task(Of Xperios.Core.ServerModelListReplyContext(Of Models.CampaignModel))
     Dim ParameterString As String = $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}"
     Return Await GetListAsync(Of Models.CampaignModel)("Campaign/GetCampaignListAsync", ParameterString, UseMaster).ConfigureAwait(False)
   End Function
 
-  Public Async Function GetCampaignAsync(ByVal Campaign As Guid, ByVal CampaignDependantsMask As Integer, Optional ByVal UseMaster As Boolean = False) As Task(Of Core.ServerModelReplyContext(Of Models.CampaignModel))
+  Public Async Function GetCampaignAsync(ByVal Campaign As Guid, ByVal CampaignDependantsMask As Integer, Optional ByVal UseMaster As Boolean = False) As Task(Of Xperios.Core.ServerModelReplyContext(Of Models.CampaignModel))
     Dim ParameterString As String = $"Campaign={Campaign}&CampaignDependantsMask={CampaignDependantsMask}"
     Return Await GetAsync(Of Models.CampaignModel)("Campaign", ParameterString, UseMaster).ConfigureAwait(False)
   End Function
@@ -117,7 +117,7 @@ Public Class CampaignProxy
 
 #Region "Updates"
 
-  Public Async Function UpdateCampaignAsync(ByVal CampaignModel As Tortenix.Models.CampaignModel, Optional ByVal UseMaster As Boolean = False) As Task(Of Core.ServerReplyContext)
+  Public Async Function UpdateCampaignAsync(ByVal CampaignModel As Tortenix.Models.CampaignModel, Optional ByVal UseMaster As Boolean = False) As Task(Of Xperios.Core.ServerReplyContext)
     Dim Result = Await UpdateAsync("Campaign", CampaignModel, UseMaster).ConfigureAwait(False)
     If Result.Success Then CampaignModel.AcceptAllChanges()
     Return Result
@@ -130,7 +130,7 @@ Public Class CampaignProxy
 #Region "Synchronization Type function (methods common with the backend database) "
 
   Public Async Function GetCampaignToSyncAsync(ByVal LastSyncDateTime As DateTime, ByVal Offset As Integer, ByVal Take As Integer, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of Models.ServerLKModelListReplyContext(Of Models.syncCampaignModel))
-    Dim oValidateLocalTableResult As Core.ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
+    Dim oValidateLocalTableResult As Xperios.Core.ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
     If oValidateLocalTableResult.Success Then
       Return Await GetToSyncAsync(Of Models.syncCampaignModel)("Campaign", oValidateLocalTableResult.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
     Else
@@ -140,13 +140,13 @@ Public Class CampaignProxy
     End If
   End Function
 
-  Public Async Function UpdateCampaignToSyncAsync(ByVal RecordInSync As Boolean, ByVal syncCampaignModel As syncCampaignModel, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of Core.ServerReplyContext)
+  Public Async Function UpdateCampaignToSyncAsync(ByVal RecordInSync As Boolean, ByVal syncCampaignModel As syncCampaignModel, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of Xperios.Core.ServerReplyContext)
     Return Await UpdateCampaignListToSyncAsync(RecordInSync, New List(Of syncCampaignModel) From {syncCampaignModel}, UseMasterDatabase)
   End Function
 
-  Public Async Function UpdateCampaignListToSyncAsync(ByVal RecordInSync As Boolean, ByVal syncCampaignModels As List(Of syncCampaignModel), Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of Core.ServerReplyContext)
+  Public Async Function UpdateCampaignListToSyncAsync(ByVal RecordInSync As Boolean, ByVal syncCampaignModels As List(Of syncCampaignModel), Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of Xperios.Core.ServerReplyContext)
 
-    Dim oValidateLocalTableResult As Core.ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
+    Dim oValidateLocalTableResult As Xperios.Core.ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
     If oValidateLocalTableResult.Success = False Then
       Return oValidateLocalTableResult.ToServerReplyContext
     End If
@@ -164,7 +164,7 @@ Public Class CampaignProxy
     iSQL.CommandType = CommandType.Text
 
 
-    Dim scrc As New Core.ServerReplyContext
+    Dim scrc As New Xperios.Core.ServerReplyContext
 
 
     Try
@@ -241,9 +241,9 @@ Public Class CampaignProxy
     Return scrc
   End Function
 
-  Public Async Function DeleteCampaignToSyncAsync(ByVal RecordInSync As Boolean, ByVal Campaign As Guid, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of Core.ServerReplyContext)
+  Public Async Function DeleteCampaignToSyncAsync(ByVal RecordInSync As Boolean, ByVal Campaign As Guid, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of Xperios.Core.ServerReplyContext)
 
-    Dim oValidateLocalTableResult As Core.ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
+    Dim oValidateLocalTableResult As Xperios.Core.ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
     If oValidateLocalTableResult.Success = False Then
       Return oValidateLocalTableResult.ToServerReplyContext
     End If
@@ -253,7 +253,7 @@ Public Class CampaignProxy
       LocalTableName += "Master"
     End If
 
-    Dim scrc As New Core.ServerReplyContext
+    Dim scrc As New Xperios.Core.ServerReplyContext
 
     If RecordInSync = True Then
 
@@ -291,9 +291,9 @@ Public Class CampaignProxy
 
   End Function
 
-  Public Async Function DeleteCampaignListToSyncAsync(ByVal RecordInSync As Boolean, ByVal syncCampaignGuids As List(Of Guid), Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of Core.ServerReplyContext)
+  Public Async Function DeleteCampaignListToSyncAsync(ByVal RecordInSync As Boolean, ByVal syncCampaignGuids As List(Of Guid), Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of Xperios.Core.ServerReplyContext)
 
-    Dim oValidateLocalTableResult As Core.ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
+    Dim oValidateLocalTableResult As Xperios.Core.ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
     If oValidateLocalTableResult.Success = False Then
       Return oValidateLocalTableResult.ToServerReplyContext
     End If
@@ -311,7 +311,7 @@ Public Class CampaignProxy
       SyncCampaigns += "'" & syncCampaign.ToString & "'"
     Next
 
-    Dim scrc As New Core.ServerReplyContext
+    Dim scrc As New Xperios.Core.ServerReplyContext
 
     If RecordInSync = True Then
 
@@ -356,7 +356,7 @@ Public Class CampaignProxy
 
     Dim oCampaigns As New Models.ServerLKModelListReplyContext(Of Models.LKCampaignModel)
 
-    Dim vt As Core.ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
+    Dim vt As Xperios.Core.ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
     Dim LocalTableName As String = "tblCampaign"
     If UseMasterDatabase = True Then
       LocalTableName += "Master"
@@ -403,7 +403,7 @@ Public Class CampaignProxy
     Dim oCampaign As New Models.ServerLKModelReplyContext(Of Models.LKCampaignModel)
     Dim SQL As String = ""
 
-    Dim vt As Core.ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
+    Dim vt As Xperios.Core.ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
     Dim LocalTableName As String = "tblCampaign"
     If UseMasterDatabase = True Then
       LocalTableName += "Master"

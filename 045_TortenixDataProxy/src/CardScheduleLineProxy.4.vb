@@ -2,7 +2,7 @@ Imports Tortenix.Models
 Imports Tortenix.Core
 Partial public Class CardScheduleLineProxy
     Inherits TortenixBaseProxy
-    Public Async Function UpdateCardScheduleLineListAsync(ByVal CardScheduleLineModels As List(Of CardScheduleLineModel), Optional UseMaster As Boolean = False) As Task(Of Core.ServerReplyContext)
+    Public Async Function UpdateCardScheduleLineListAsync(ByVal CardScheduleLineModels As List(Of CardScheduleLineModel), Optional UseMaster As Boolean = False) As Task(Of Xperios.Core.ServerReplyContext)
         ' An empty list skips the database and returns a new reply context; a null list throws
         ' here.
         If CardScheduleLineModels.Count > 0 Then

@@ -1,7 +1,7 @@
 Imports System.Text
 Imports Newtonsoft.Json
 Imports Tortenix.Core
-Imports Tortenix.Core.BaseModel
+Imports Tortenix.Xperios.Core.BaseModel
 Imports Tortenix.Models
 Imports Microsoft.Data.Sqlite
 

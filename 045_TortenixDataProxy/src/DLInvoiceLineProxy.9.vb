@@ -8,9 +8,9 @@ Partial Public Class DLInvoiceLineProxy
     Inherits TortenixBaseProxy
 
     <DebuggerStepThrough>
-    Public Async Function SelectAuthoriseTaskAsync() As Task(Of Core.ServerModelListReplyContext(Of Models.DLAdjustment_AuthoriseTaskModel))
+    Public Async Function SelectAuthoriseTaskAsync() As Task(Of Xperios.Core.ServerModelListReplyContext(Of Models.DLAdjustment_AuthoriseTaskModel))
 
-        Dim mRes As New Core.ServerModelListReplyContext(Of Models.DLAdjustment_AuthoriseTaskModel)
+        Dim mRes As New Xperios.Core.ServerModelListReplyContext(Of Models.DLAdjustment_AuthoriseTaskModel)
 
         ' Inner joins drop any line whose invoice or debtor contact row is missing. Only lines
         ' with Status 'P' are returned.

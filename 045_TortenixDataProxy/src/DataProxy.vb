@@ -22,8 +22,8 @@ Public Class SQLManagerProxy
 
 		Return Await PostSQLCommandModelAsync(
 			"SQLManager/ExecuteSelectQueryAsync",
-			CommandModel:=SQLCommandModel,
-			UseMaster:=False
+			Body:=SQLCommandModel,
+			UseMasterDatabase:=False
 			).ConfigureAwait(False)
 	End Function
 
@@ -47,8 +47,8 @@ Public Class SQLManagerProxy
 
 		Return Await GetObjectAsync(Of String)(
 			"SQLManager/CheckDeleteAllowedAsync",
-			URLSegment:=urlSegment,
-			UseMaster:=UseMaster
+			query:=urlSegment,
+			UseMasterDatabase:=UseMaster
 			).ConfigureAwait(False)
 	End Function
 
@@ -78,8 +78,8 @@ Public Class syncCacheManagerProxy
 
 		Dim replyLCL As ServerObjectReplyContext(Of DatabaseCacheModel) = Await GetObjectAsync(Of DatabaseCacheModel)(
 			"syncCacheManager/GetCacheChangedListAsync",
-			URLSegment:=URLSegment,
-			UseMaster:=False
+			query:=URLSegment,
+			UseMasterDatabase:=False
 			).ConfigureAwait(False)
 		' If the local request fails, its reply is returned and the shared database is never
 		' queried.
@@ -91,8 +91,8 @@ Public Class syncCacheManagerProxy
 		' the shared database.
 		Dim replySCS As ServerObjectReplyContext(Of DatabaseCacheModel) = Await GetObjectAsync(Of DatabaseCacheModel)(
 			"syncCacheManager/GetCacheChangedListAsync",
-			URLSegment:=URLSegment,
-			UseMaster:=True
+			query:=URLSegment,
+			UseMasterDatabase:=True
 			).ConfigureAwait(False)
 		If Not replySCS.Success Then Return replySCS
 
@@ -130,8 +130,8 @@ Public Class syncCacheManagerProxy
 		Return Await GetObjectAsync(
 			Of DatabaseCacheModel)(
 			"syncCacheManager/GetCacheFullTableListAsync",
-			URLSegment:=URLSegment,
-			UseMaster:=False
+			query:=URLSegment,
+			UseMasterDatabase:=False
 			).ConfigureAwait(False)
 
 	End Function

@@ -11,8 +11,8 @@ Public Class DiscountCodeProxy
     Inherits TortenixBaseProxy
 
     'Local database caching functions
-    Public Function ValidateLocalTable(Optional UseMasterDatabase As Boolean = False) As Core.ServerObjectReplyContext(Of Boolean)
-        Dim reply = New Core.ServerObjectReplyContext(Of Boolean) With {.ReplyObject = True}
+    Public Function ValidateLocalTable(Optional UseMasterDatabase As Boolean = False) As Xperios.Core.ServerObjectReplyContext(Of Boolean)
+        Dim reply = New Xperios.Core.ServerObjectReplyContext(Of Boolean) With {.ReplyObject = True}
 
         Dim TableName = "tblDiscountCode"
         If UseMasterDatabase Then

@@ -8,8 +8,8 @@ Imports Microsoft.Data.Sqlite
 Partial Public Class EventProxy
 	Inherits TortenixBaseProxy
 
-       Public Async Function EventNextCodeAsync() As Task(Of Core.ServerReplyContext)
-           Dim context As New Core.ServerReplyContext
+       Public Async Function EventNextCodeAsync() As Task(Of Xperios.Core.ServerReplyContext)
+           Dim context As New Xperios.Core.ServerReplyContext
            ' Only codes containing a hyphen count, and the number before the first hyphen is
            ' used. For example, "1000042-B" gives 1000043, and with no such codes the result is
            ' 1000001.

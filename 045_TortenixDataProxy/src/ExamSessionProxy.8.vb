@@ -6,8 +6,8 @@ Imports Microsoft.Data.Sqlite
 Partial Public Class ExamSessionProxy
     Inherits TortenixBaseProxy
 
-    Public Async Function ExamSessionNextCodeAsync() As Task(Of Core.ServerReplyContext)
-        Dim scx As New Core.ServerReplyContext
+    Public Async Function ExamSessionNextCodeAsync() As Task(Of Xperios.Core.ServerReplyContext)
+        Dim scx As New Xperios.Core.ServerReplyContext
         ' Uses the number before the first hyphen of each code. With no hyphenated codes the
         ' result is 1000001, and a highest code of 1000042-B gives 1000043.
         Dim sql2 = "select ifnull(max(Cast(substr(ExamSessionCode,1,instr(ExamSessionCode,'-')-1) as decimal)),1000000)+1 from tblExamSession where ExamSessionCode like '%-%'"

@@ -48,7 +48,7 @@ Partial Public Class GroupProxy
 		' may follow it.
 		_SQL &= " where ActivityLevel = @ActivityLevel and " & _TableName & ".RecordDeleted=0 " & _SortOrder
 
-		Using _SQLCommand As SqliteCommand = New SqliteCommand(_SQL, Tortenix.Core.LocalDatabase.LocalDatabaseConnection)
+		Using _SQLCommand As SqliteCommand = New SqliteCommand(_SQL, LocalDatabase.LocalDatabaseConnection)
 			Try
 				_SQLCommand.CommandType = CommandType.Text
 				' The Guid is bound as text in its default form, e.g. 36 lowercase characters with
@@ -109,7 +109,7 @@ Partial Public Class GroupProxy
 		' The sort order must stay the final clause here as well.
 		_SQL &= " where CentreID = @CentreID and " & _TableName & ".RecordDeleted=0 " & _SortOrder
 
-		Using _SQLCommand As SqliteCommand = New SqliteCommand(_SQL, Tortenix.Core.LocalDatabase.LocalDatabaseConnection)
+		Using _SQLCommand As SqliteCommand = New SqliteCommand(_SQL, LocalDatabase.LocalDatabaseConnection)
 			Try
 				_SQLCommand.CommandType = CommandType.Text
 				_SQLCommand.Parameters.AddWithValue("@CentreID", CentreID.ToString())
@@ -164,7 +164,7 @@ Partial Public Class GroupProxy
 		' The sort order must stay the final clause here as well.
 		_SQL &= " where Department = @Department and " & _TableName & ".RecordDeleted=0 " & _SortOrder
 
-		Using _SQLCommand As SqliteCommand = New SqliteCommand(_SQL, Tortenix.Core.LocalDatabase.LocalDatabaseConnection)
+		Using _SQLCommand As SqliteCommand = New SqliteCommand(_SQL, LocalDatabase.LocalDatabaseConnection)
 			Try
 				_SQLCommand.CommandType = CommandType.Text
 				_SQLCommand.Parameters.AddWithValue("@Department", Department.ToString())
@@ -219,7 +219,7 @@ Partial Public Class GroupProxy
 		' The sort order must stay the final clause here as well.
 		_SQL &= " where Genre = @Genre and " & _TableName & ".RecordDeleted=0 " & _SortOrder
 
-		Using _SQLCommand As SqliteCommand = New SqliteCommand(_SQL, Tortenix.Core.LocalDatabase.LocalDatabaseConnection)
+		Using _SQLCommand As SqliteCommand = New SqliteCommand(_SQL, LocalDatabase.LocalDatabaseConnection)
 			Try
 				_SQLCommand.CommandType = CommandType.Text
 				_SQLCommand.Parameters.AddWithValue("@Genre", Genre.ToString())

@@ -11,8 +11,8 @@ Public Class InterestSourceProxy
 		Me.APIKey = APIKey
 	End Sub
 
-	Public Shadows Function ValidateLocalTable(Optional ByVal UseMasterDatabase As Boolean = False) As Core.ServerObjectReplyContext(Of Boolean)
-		Dim ReturnValue As New Core.ServerObjectReplyContext(Of Boolean) With {
+	Public Shadows Function ValidateLocalTable(Optional ByVal UseMasterDatabase As Boolean = False) As Xperios.Core.ServerObjectReplyContext(Of Boolean)
+		Dim ReturnValue As New Xperios.Core.ServerObjectReplyContext(Of Boolean) With {
 			  .ReplyObject = True
 		  }
 		Dim objectName As String = "tblInterestSource"
@@ -23,7 +23,7 @@ Public Class InterestSourceProxy
 			If currentVersion.Success = False Then
 				Return currentVersion.asServerObjectReplyContext(Of Boolean)(False)
 			End If
-			Dim objectExists As Core.ServerObjectReplyContext(Of Boolean) = LocalDatabase.TableExists(objectName)
+			Dim objectExists As Xperios.Core.ServerObjectReplyContext(Of Boolean) = LocalDatabase.TableExists(objectName)
 			If objectExists.Success = False Then Return objectExists
 			If currentVersion.ReplyObject <> requiredVersion OrElse objectExists.ReplyObject = False Then
 				Dim sbSQL As Text.StringBuilder

@@ -111,9 +111,9 @@ Public Class IssueKnownProxy
 		model.DateCreated = CType(sdr("DateCreated"), Date)
 		' These columns allow NULL, so they are read through the nullable helper. DateCreated and
 		' Archive are NOT NULL and are cast directly.
-		model.DateExpected = ProxyHelper.ReadSQLiteNullable(Of System.DateTime)(sdr("DateExpected"), "DateTime")
-		model.DateResolved = ProxyHelper.ReadSQLiteNullable(Of System.DateTime)(sdr("DateResolved"), "DateTime")
-		model.DateRead = ProxyHelper.ReadSQLiteNullable(Of System.DateTime)(sdr("DateRead"), "DateTime")
+		model.DateExpected = CType(ProxyHelper.ReadSQLiteNullable(Of System.DateTime)(sdr("DateExpected"), "DateTime"), Date?)
+		model.DateResolved = CType(ProxyHelper.ReadSQLiteNullable(Of System.DateTime)(sdr("DateResolved"), "DateTime"), Date?)
+		model.DateRead = CType(ProxyHelper.ReadSQLiteNullable(Of System.DateTime)(sdr("DateRead"), "DateTime"), Date?)
 		model.Archive = CType(sdr("Archive"), Boolean)
 
 		Return model

@@ -42,7 +42,7 @@ Public Class LocalAuthorityProxy
 
             Dim rplVersionNumber = LocalDatabase.GetLocalObjectVersionNo(TableName)
             If Not rplVersionNumber.Success Then
-                Reply = rplVersionNumber.asServerObjectReplyContext(Of Boolean)()
+                Reply = rplVersionNumber.asServerObjectReplyContext(Of Boolean)(False)
                 Return Reply
             End If
             Dim rplExists = LocalDatabase.TableExists(TableName)

@@ -28,7 +28,7 @@ Public Class MarketingListItemProxy
     ''' holds no rows.
     ''' </summary>
     Public Function ValidateLocalTable(ByVal Optional UseMasterDatabase As Boolean = False) As ServerObjectReplyContext(Of Boolean)
-        Dim rtn As New Tortenix.Core.ServerObjectReplyContext(Of Boolean) With {.ReplyObject = True}
+        Dim rtn As New Tortenix.Xperios.Core.ServerObjectReplyContext(Of Boolean) With {.ReplyObject = True}
         Dim LocalTableName As String = "tblMarketingListItem"
         If UseMasterDatabase = True Then LocalTableName &= "Master"
 

@@ -16,7 +16,7 @@ Public Class ParameterPortalProxy
     ''' </summary>
     ''' <returns>ServerReply with ParameterPortalModel as appropriate.</returns>
     Public Async Function GetParameterPortalAsync(Optional UseMaster As Boolean = False) As Task(Of ServerModelReplyContext(Of ParameterPortalModel))
-        Return Await GetAsync(Of ParameterPortalModel)(NameOf(ParameterPortal), "", UseMaster).ConfigureAwait(False)
+        Return Await GetAsync(Of ParameterPortalModel)(NameOf(ParameterPortalModel.ParameterPortal), "", UseMaster).ConfigureAwait(False)
     End Function
 
 
@@ -31,7 +31,7 @@ Public Class ParameterPortalProxy
                                                      Optional UseMaster As Boolean = False) As Task(Of ServerReplyContext)
         ' ConfigureAwait(False) lets the rest of this method resume off the caller's context,
         ' so accepting changes may run on another thread.
-        Dim cmd = Await UpdateAsync(NameOf(ParameterPortal), ParameterPortalModel, UseMaster).ConfigureAwait(False)
+        Dim cmd = Await UpdateAsync(NameOf(ParameterPortalModel.ParameterPortal), ParameterPortalModel, UseMaster).ConfigureAwait(False)
         ' Changes are accepted only when the server reports success; on failure they stay
         ' unaccepted, so the caller can retry or discard them.
         If cmd.Success Then ParameterPortalModel.AcceptAllChanges()

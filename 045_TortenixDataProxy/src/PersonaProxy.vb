@@ -173,7 +173,7 @@ Public Class PersonaProxy
         Dim SqlInsertCmd As New SqliteCommand(SQLInsert, LocalDatabase.LocalDatabaseConnection)
         SqlInsertCmd.CommandType = CommandType.Text
 
-        Dim ReplyContext As New Tortenix.Core.ServerReplyContext
+        Dim ReplyContext As New Tortenix.Xperios.Core.ServerReplyContext
 
         Try
 
@@ -264,7 +264,7 @@ Public Class PersonaProxy
         If UseMasterDatabase = True Then
             TableName = TableName & "Master"
         End If
-        Dim ReplyContext As New Tortenix.Core.ServerReplyContext
+        Dim ReplyContext As New Tortenix.Xperios.Core.ServerReplyContext
         If RecordInSync Then
             Using SqlDeleteCmd As New SqliteCommand("Delete from " & TableName & " where [Persona] = @Persona", LocalDatabase.LocalDatabaseConnection)
                 SqlDeleteCmd.CommandType = CommandType.Text
@@ -313,7 +313,7 @@ Public Class PersonaProxy
             End If
             Guids = Guids & "'" & syncPersonaGuid.ToString & "'"
         Next
-        Dim ReplyContext As New Tortenix.Core.ServerReplyContext
+        Dim ReplyContext As New Tortenix.Xperios.Core.ServerReplyContext
         If RecordInSync Then
             Using SqlDeleteCmd As New SqliteCommand("Delete from " & TableName & " where [Persona] In (" & Guids & ")", LocalDatabase.LocalDatabaseConnection)
                 SqlDeleteCmd.CommandType = CommandType.Text

@@ -12,8 +12,8 @@ Public Class ProspectusItemLanguageProxy
         Me.APIKey = APIKey
     End Sub
 
-    Public Shadows Function ValidateLocalTable(Optional UseMasterDatabase As Boolean = False) As Core.ServerObjectReplyContext(Of Boolean)
-        Dim RetVal As New Core.ServerObjectReplyContext(Of Boolean)
+    Public Shadows Function ValidateLocalTable(Optional UseMasterDatabase As Boolean = False) As Xperios.Core.ServerObjectReplyContext(Of Boolean)
+        Dim RetVal As New Xperios.Core.ServerObjectReplyContext(Of Boolean)
         RetVal.ReplyObject = True
 
         Dim TableName As String = "tblProspectusItemLanguage"
@@ -99,43 +99,43 @@ Public Class ProspectusItemLanguageProxy
         Return "Select * from " & TableName & ""
     End Function
 
-    Public Async Function GetProspectusItemLanguageListAsync(IncludeArchive As Boolean, Offset As Integer, Take As Integer, Optional UseMaster As Boolean = False) As Task(Of Core.ServerModelListReplyContext(Of ProspectusItemLanguageModel))
+    Public Async Function GetProspectusItemLanguageListAsync(IncludeArchive As Boolean, Offset As Integer, Take As Integer, Optional UseMaster As Boolean = False) As Task(Of Xperios.Core.ServerModelListReplyContext(Of ProspectusItemLanguageModel))
         Dim EndPoint As String = $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}"
-        Dim RetVal As Core.ServerModelListReplyContext(Of ProspectusItemLanguageModel) = Await Me.GetListAsync(Of ProspectusItemLanguageModel)("ProspectusItemLanguage/GetProspectusItemLanguageListAsync", EndPoint, UseMaster).ConfigureAwait(False)
+        Dim RetVal As Xperios.Core.ServerModelListReplyContext(Of ProspectusItemLanguageModel) = Await Me.GetListAsync(Of ProspectusItemLanguageModel)("ProspectusItemLanguage/GetProspectusItemLanguageListAsync", EndPoint, UseMaster).ConfigureAwait(False)
         Return RetVal
     End Function
 
-    Public Async Function GetProspectusItemLanguageAsync(ProspectusItemLanguage As Guid, Optional UseMaster As Boolean = False) As Task(Of Core.ServerModelReplyContext(Of ProspectusItemLanguageModel))
+    Public Async Function GetProspectusItemLanguageAsync(ProspectusItemLanguage As Guid, Optional UseMaster As Boolean = False) As Task(Of Xperios.Core.ServerModelReplyContext(Of ProspectusItemLanguageModel))
         Dim EndPoint As String = $"ProspectusItemLanguage={ProspectusItemLanguage}"
-        Dim RetVal As Core.ServerModelReplyContext(Of ProspectusItemLanguageModel) = Await Me.GetAsync(Of ProspectusItemLanguageModel)("ProspectusItemLanguage", EndPoint, UseMaster).ConfigureAwait(False)
+        Dim RetVal As Xperios.Core.ServerModelReplyContext(Of ProspectusItemLanguageModel) = Await Me.GetAsync(Of ProspectusItemLanguageModel)("ProspectusItemLanguage", EndPoint, UseMaster).ConfigureAwait(False)
         Return RetVal
     End Function
 
-    Public Async Function GetProspectusItemLanguageByProspectusItemAsync(ProspectusItem As Guid, Optional UseMaster As Boolean = False) As Task(Of Core.ServerModelListReplyContext(Of ProspectusItemLanguageModel))
+    Public Async Function GetProspectusItemLanguageByProspectusItemAsync(ProspectusItem As Guid, Optional UseMaster As Boolean = False) As Task(Of Xperios.Core.ServerModelListReplyContext(Of ProspectusItemLanguageModel))
         Dim EndPoint As String = $"ProspectusItem={ProspectusItem}"
-        Dim RetVal As Core.ServerModelListReplyContext(Of ProspectusItemLanguageModel) = Await Me.GetListAsync(Of ProspectusItemLanguageModel)("ProspectusItemLanguage/GetProspectusItemLanguageByProspectusItemAsync", EndPoint, UseMaster).ConfigureAwait(False)
+        Dim RetVal As Xperios.Core.ServerModelListReplyContext(Of ProspectusItemLanguageModel) = Await Me.GetListAsync(Of ProspectusItemLanguageModel)("ProspectusItemLanguage/GetProspectusItemLanguageByProspectusItemAsync", EndPoint, UseMaster).ConfigureAwait(False)
         Return RetVal
     End Function
 
-    Public Async Function GetProspectusItemLanguageByLanguageAsync(Language As Guid, Optional UseMaster As Boolean = False) As Task(Of Core.ServerModelListReplyContext(Of ProspectusItemLanguageModel))
+    Public Async Function GetProspectusItemLanguageByLanguageAsync(Language As Guid, Optional UseMaster As Boolean = False) As Task(Of Xperios.Core.ServerModelListReplyContext(Of ProspectusItemLanguageModel))
         Dim EndPoint As String = $"Language={Language}"
-        Dim RetVal As Core.ServerModelListReplyContext(Of ProspectusItemLanguageModel) = Await Me.GetListAsync(Of ProspectusItemLanguageModel)("ProspectusItemLanguage/GetProspectusItemLanguageByLanguageAsync", EndPoint, UseMaster).ConfigureAwait(False)
+        Dim RetVal As Xperios.Core.ServerModelListReplyContext(Of ProspectusItemLanguageModel) = Await Me.GetListAsync(Of ProspectusItemLanguageModel)("ProspectusItemLanguage/GetProspectusItemLanguageByLanguageAsync", EndPoint, UseMaster).ConfigureAwait(False)
         Return RetVal
     End Function
 
-    Public Async Function UpdateProspectusItemLanguageAsync(ProspectusItemLanguageModel As ProspectusItemLanguageModel, Optional UseMaster As Boolean = False) As Task(Of Core.ServerReplyContext)
+    Public Async Function UpdateProspectusItemLanguageAsync(ProspectusItemLanguageModel As ProspectusItemLanguageModel, Optional UseMaster As Boolean = False) As Task(Of Xperios.Core.ServerReplyContext)
 
-        Dim retVal As Core.ServerReplyContext = Await Me.UpdateAsync("ProspectusItemLanguage", ProspectusItemLanguageModel, UseMaster).ConfigureAwait(False)
+        Dim retVal As Xperios.Core.ServerReplyContext = Await Me.UpdateAsync("ProspectusItemLanguage", ProspectusItemLanguageModel, UseMaster).ConfigureAwait(False)
         If retVal.Success = True Then
             ProspectusItemLanguageModel.AcceptAllChanges()
         End If
         Return retVal
     End Function
 
-    Public Async Function UpdateProspectusItemLanguageListAsync(ProspectusItemLanguageModels As List(Of ProspectusItemLanguageModel), Optional UseMaster As Boolean = False) As Task(Of Core.ServerReplyContext)
+    Public Async Function UpdateProspectusItemLanguageListAsync(ProspectusItemLanguageModels As List(Of ProspectusItemLanguageModel), Optional UseMaster As Boolean = False) As Task(Of Xperios.Core.ServerReplyContext)
         Dim UpdateList = ProspectusItemLanguageModels.Where(Function(m) m.IsAddedOrModified = True Or m.IsDeleted = True).ToList
         If UpdateList.Count > 0 Then
-            Dim retVal As Core.ServerReplyContext = Await Me.UpdateListAsync("ProspectusItemLanguage", UpdateList, UseMaster).ConfigureAwait(False)
+            Dim retVal As Xperios.Core.ServerReplyContext = Await Me.UpdateListAsync("ProspectusItemLanguage", UpdateList, UseMaster).ConfigureAwait(False)
             If retVal.Success = True Then
                 For Each pi In UpdateList
                     pi.AcceptAllChanges()
@@ -143,7 +143,7 @@ Public Class ProspectusItemLanguageProxy
             End If
             Return retVal
         Else
-            Return New Core.ServerReplyContext
+            Return New Xperios.Core.ServerReplyContext
         End If
     End Function
 
@@ -161,17 +161,17 @@ Public Class ProspectusItemLanguageProxy
         End If
     End Function
 
-    Public Async Function UpdateProspectusItemLanguageToSyncAsync(RecordInSync As Boolean, syncProspectusItemLanguageModel As syncProspectusItemLanguageModel, Optional UseMasterDatabase As Boolean = False) As Task(Of Core.ServerReplyContext)
+    Public Async Function UpdateProspectusItemLanguageToSyncAsync(RecordInSync As Boolean, syncProspectusItemLanguageModel As syncProspectusItemLanguageModel, Optional UseMasterDatabase As Boolean = False) As Task(Of Xperios.Core.ServerReplyContext)
 
         Dim syncProspectusItemLanguageModels As New List(Of syncProspectusItemLanguageModel)
         syncProspectusItemLanguageModels.Add(syncProspectusItemLanguageModel)
-        Dim retVal As Core.ServerReplyContext = Await UpdateProspectusItemLanguageListToSyncAsync(RecordInSync, syncProspectusItemLanguageModels, UseMasterDatabase)
+        Dim retVal As Xperios.Core.ServerReplyContext = Await UpdateProspectusItemLanguageListToSyncAsync(RecordInSync, syncProspectusItemLanguageModels, UseMasterDatabase)
         Return retVal
     End Function
 
-    Public Async Function UpdateProspectusItemLanguageListToSyncAsync(RecordInSync As Boolean, syncProspectusItemLanguageModels As List(Of syncProspectusItemLanguageModel), Optional UseMasterDatabase As Boolean = False) As Task(Of Core.ServerReplyContext)
+    Public Async Function UpdateProspectusItemLanguageListToSyncAsync(RecordInSync As Boolean, syncProspectusItemLanguageModels As List(Of syncProspectusItemLanguageModel), Optional UseMasterDatabase As Boolean = False) As Task(Of Xperios.Core.ServerReplyContext)
 
-        Dim RetVal As Core.ServerReplyContext
+        Dim RetVal As Xperios.Core.ServerReplyContext
 
         'need to validate the Local Table
         Dim validateContext = Me.ValidateLocalTable(UseMasterDatabase)
@@ -193,7 +193,7 @@ Public Class ProspectusItemLanguageProxy
         Dim saveSQL As New SqliteCommand("Insert into " & TableName & "([ProspectusItemLanguage],[ProspectusItem],[Language],[Title],[DescriptionDetail],[PriceDetail],[ModifiedDateTime],[LastSyncDateTime],[RecordDeleted]) values (@ProspectusItemLanguage,@ProspectusItem,@Language,@Title,@DescriptionDetail,@PriceDetail,@ModifiedDateTime,@LastSyncDateTime,0)", LocalDatabase.LocalDatabaseConnection)
         saveSQL.CommandType = Data.CommandType.Text
 
-        RetVal = New Core.ServerReplyContext
+        RetVal = New Xperios.Core.ServerReplyContext
         Try
 
             For Each ProspectusItemLanguageModel In syncProspectusItemLanguageModels
@@ -282,7 +282,7 @@ Public Class ProspectusItemLanguageProxy
 
     End Function
 
-    Public Async Function DeleteProspectusItemLanguageToSyncAsync(RecordInSync As Boolean, ProspectusItemLanguage As Guid, Optional UseMasterDatabase As Boolean = False) As Task(Of Core.ServerReplyContext)
+    Public Async Function DeleteProspectusItemLanguageToSyncAsync(RecordInSync As Boolean, ProspectusItemLanguage As Guid, Optional UseMasterDatabase As Boolean = False) As Task(Of Xperios.Core.ServerReplyContext)
 
         'need to validate the Local Table
         Dim validateContext = Me.ValidateLocalTable(UseMasterDatabase)
@@ -295,7 +295,7 @@ Public Class ProspectusItemLanguageProxy
             TableName &= "Master"
         End If
 
-        Dim retVal = New Core.ServerReplyContext
+        Dim retVal = New Xperios.Core.ServerReplyContext
 
         If RecordInSync = True Then
             Using deleteSql As New SqliteCommand("Delete from " & TableName & " where [ProspectusItemLanguage] = @ProspectusItemLanguage", LocalDatabase.LocalDatabaseConnection)
@@ -328,7 +328,7 @@ Public Class ProspectusItemLanguageProxy
 
     End Function
 
-    Public Async Function DeleteProspectusItemLanguageListToSyncAsync(RecordInSync As Boolean, syncProspectusItemLanguageGuids As List(Of Guid), Optional UseMasterDatabase As Boolean = False) As Task(Of Core.ServerReplyContext)
+    Public Async Function DeleteProspectusItemLanguageListToSyncAsync(RecordInSync As Boolean, syncProspectusItemLanguageGuids As List(Of Guid), Optional UseMasterDatabase As Boolean = False) As Task(Of Xperios.Core.ServerReplyContext)
 
         'need to validate the Local Table
         Dim validateContext = Me.ValidateLocalTable(UseMasterDatabase)
@@ -350,7 +350,7 @@ Public Class ProspectusItemLanguageProxy
         Next
 
         Dim deleteSql As SqliteCommand
-        Dim retVal = New Core.ServerReplyContext
+        Dim retVal = New Xperios.Core.ServerReplyContext
         If RecordInSync = True Then
             deleteSql = New SqliteCommand("Delete from " & TableName & " where [ProspectusItemLanguage] In (" & stbGuidList & ")", LocalDatabase.LocalDatabaseConnection)
             Try
@@ -421,15 +421,15 @@ Public Class ProspectusItemLanguageProxy
                     End Using
                     Return RetVal
                 Catch ex As Exception
-                    CType(RetVal, Core.ServerReplyContext).Success = False
-                    CType(RetVal, Core.ServerReplyContext).ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
-                    CType(RetVal, Core.ServerReplyContext).ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(getSQL)
+                    CType(RetVal, Xperios.Core.ServerReplyContext).Success = False
+                    CType(RetVal, Xperios.Core.ServerReplyContext).ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
+                    CType(RetVal, Xperios.Core.ServerReplyContext).ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(getSQL)
                     Return RetVal
                 End Try
             End Using
         Else
-            CType(RetVal, Core.ServerReplyContext).Success = False
-            CType(RetVal, Core.ServerReplyContext).ErrorContext = validateContext.ErrorContext
+            CType(RetVal, Xperios.Core.ServerReplyContext).Success = False
+            CType(RetVal, Xperios.Core.ServerReplyContext).ErrorContext = validateContext.ErrorContext
             Return RetVal
         End If
 
@@ -467,8 +467,8 @@ Public Class ProspectusItemLanguageProxy
 
     End Function
 
-    Public Async Function ProspectusItemLanguageLookupByProspectusItemAsync(ProspectusItem As Guid, Optional UseMasterDatabase As Boolean = False) As Task(Of Core.ServerModelListReplyContext(Of Models.LKProspectusItemLanguageModel))
-        Dim RetVal = New Core.ServerModelListReplyContext(Of Models.LKProspectusItemLanguageModel)
+    Public Async Function ProspectusItemLanguageLookupByProspectusItemAsync(ProspectusItem As Guid, Optional UseMasterDatabase As Boolean = False) As Task(Of Xperios.Core.ServerModelListReplyContext(Of Models.LKProspectusItemLanguageModel))
+        Dim RetVal = New Xperios.Core.ServerModelListReplyContext(Of Models.LKProspectusItemLanguageModel)
         Dim validateContext = Me.ValidateLocalTable(UseMasterDatabase)
         Dim TableName As String = "tblProspectusItemLanguage"
         If UseMasterDatabase = True Then
@@ -509,8 +509,8 @@ Public Class ProspectusItemLanguageProxy
 
     End Function
 
-    Public Async Function ProspectusItemLanguageLookupByLanguageAsync(Language As Guid, Optional UseMasterDatabase As Boolean = False) As Task(Of Core.ServerModelListReplyContext(Of Models.LKProspectusItemLanguageModel))
-        Dim RetVal = New Core.ServerModelListReplyContext(Of Models.LKProspectusItemLanguageModel)
+    Public Async Function ProspectusItemLanguageLookupByLanguageAsync(Language As Guid, Optional UseMasterDatabase As Boolean = False) As Task(Of Xperios.Core.ServerModelListReplyContext(Of Models.LKProspectusItemLanguageModel))
+        Dim RetVal = New Xperios.Core.ServerModelListReplyContext(Of Models.LKProspectusItemLanguageModel)
         Dim validateContext = Me.ValidateLocalTable(UseMasterDatabase)
         Dim TableName As String = "tblProspectusItemLanguage"
         If UseMasterDatabase = True Then

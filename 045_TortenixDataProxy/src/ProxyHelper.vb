@@ -14,6 +14,8 @@ Public Class ProxyHelper
     
     Public Shared Property DataMgrInstance As DataMgrInstanceEnum = DataMgrInstanceEnum.LiveData
     Public Shared Property APIConnectorInstance As DataMgrInstanceEnum = DataMgrInstanceEnum.LiveData
+    ' Read by the sync deletes before they run their commands; off unless a caller sets it.
+    Public Shared Property LogSQL As Boolean
 
     Public Shared Function LiveOrTest() As String
         If DataMgrInstance = DataMgrInstanceEnum.LiveData Then

@@ -108,15 +108,6 @@ Partial Public Class PupilProxy
     End Function
 
 
-    ''' <summary>
-    ''' The join returns only contacts with a relationship row for the pupil; a contact linked twice
-    ''' appears twice.
-    ''' </summary>
-    Private Const sql_SelectPotentialPayers As String = "select tblContact.ContactID,tblContact.Individual, " &
-    "tblContact.ContactName,tblContact.FirstName,tblContact.LastName,tblContact.ContactCategory " &
-    "from tblContact,tblPupilContactContactRelationship where tblPupilContactContactRelationship.ContactID = tblContact.ContactID " &
-    "and tblPupilContactContactRelationship.PupilID = @PupilID " &
-    "order by tblContact.ContactName"
 
 
 

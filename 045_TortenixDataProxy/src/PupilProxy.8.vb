@@ -5,7 +5,7 @@ Imports Tortenix.Core
 
 Partial Public Class PupilProxy
     Inherits TortenixBaseProxy
-    Public Async Function DeletePupilToSyncAsync(RecordInSync As Boolean, PupilID As Guid, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of Tortenix.Core.ServerReplyContext)
+    Public Async Function DeletePupilToSyncAsync(RecordInSync As Boolean, PupilID As Guid, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
         Dim SR As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
         If SR.Success Then
@@ -47,7 +47,7 @@ Partial Public Class PupilProxy
 
 
     End Function
-    Public Async Function DeletePupilListToSyncAsync(RecordInSync As Boolean, syncPupilIDGuids As List(Of Guid), Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of Tortenix.Core.ServerReplyContext)
+    Public Async Function DeletePupilListToSyncAsync(RecordInSync As Boolean, syncPupilIDGuids As List(Of Guid), Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
         Dim SR As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
         If SR.Success Then

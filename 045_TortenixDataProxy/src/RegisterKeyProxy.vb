@@ -242,7 +242,7 @@ Public Class RegisterKeyProxy
             InsertCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
           Else
             InsertCmd.Parameters.AddWithValue("@ModifiedDateTime", $"{Date.Now:yyyy-MM-dd HH:mm}")
-            InsertCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{DirectCast(sk, ServerLKModel).LastSyncDateTime}")
+            InsertCmd.Parameters.AddWithValue("@LastSyncDateTime", $"{sk.LastSyncDateTime}")
           End If
           Try
             Await InsertCmd.ExecuteNonQueryAsync()

@@ -24,8 +24,8 @@ Public Class RelationshipTypeProxy
     ''' <summary>
     ''' Checks the Database to ensure that the required objects are present if they are not this routine will update the database structure
     ''' </summary>
-    Public Function ValidateLocalTable(Optional ByVal UseMasterDatabase As Boolean = False) As Core.ServerObjectReplyContext(Of Boolean)
-        Dim RC As New Core.ServerObjectReplyContext(Of Boolean) With {.ReplyObject = True}
+    Public Function ValidateLocalTable(Optional ByVal UseMasterDatabase As Boolean = False) As Xperios.Core.ServerObjectReplyContext(Of Boolean)
+        Dim RC As New Xperios.Core.ServerObjectReplyContext(Of Boolean) With {.ReplyObject = True}
 
         Dim TableName As String = "tblRelationshipType"
         If UseMasterDatabase Then
@@ -36,12 +36,12 @@ Public Class RelationshipTypeProxy
         If Not LocalDatabase.ValidatedObjectList.Contains(TableName) Then
             'Check the Schema version if the current schema version > stored schema version then run the update(s)
             Dim RequiredRevision As Integer = 2
-            Dim TableVersionRC As Core.ServerObjectReplyContext(Of Integer) = LocalDatabase.GetLocalObjectVersionNo(TableName)
+            Dim TableVersionRC As Xperios.Core.ServerObjectReplyContext(Of Integer) = LocalDatabase.GetLocalObjectVersionNo(TableName)
             If Not TableVersionRC.Success Then
                 RC = TableVersionRC.asServerObjectReplyContext(False)
                 Return RC
             End If
-            Dim TableExistsRC As Core.ServerObjectReplyContext(Of Boolean) = LocalDatabase.TableExists(TableName)
+            Dim TableExistsRC As Xperios.Core.ServerObjectReplyContext(Of Boolean) = LocalDatabase.TableExists(TableName)
             If Not TableExistsRC.Success Then
                 Return TableExistsRC
             End If
@@ -126,14 +126,14 @@ Public Class RelationshipTypeProxy
 
     Public Async Function GetRelationshipTypeListAsync(ByVal IncludeArchive As Boolean, ByVal Offset As Integer, ByVal Take As Integer, Optional ByVal UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of RelationshipTypeModel))
         Dim Addr As String = String.Format("IncludeArchive={0}&Offset={1}&Take={2}", IncludeArchive, Offset, Take)
-        Dim Reply As Core.ServerModelListReplyContext(Of RelationshipTypeModel) = Await GetListAsync(Of RelationshipTypeModel)("RelationshipType/GetRelationshipTypeListAsync", Addr, UseMaster).ConfigureAwait(False)
+        Dim Reply As Xperios.Core.ServerModelListReplyContext(Of RelationshipTypeModel) = Await GetListAsync(Of RelationshipTypeModel)("RelationshipType/GetRelationshipTypeListAsync", Addr, UseMaster).ConfigureAwait(False)
         Return Reply
     End Function
 
 
     Public Async Function GetRelationshipTypeAsync(ByVal RelationshipType As Guid, Optional ByVal UseMaster As Boolean = False) As Task(Of ServerModelReplyContext(Of RelationshipTypeModel))
         Dim Addr As String = String.Format("RelationshipType={0}", RelationshipType)
-        Dim Reply As Core.ServerModelReplyContext(Of RelationshipTypeModel) = Await GetAsync(Of RelationshipTypeModel)("RelationshipType", Addr, UseMaster).ConfigureAwait(False)
+        Dim Reply As Xperios.Core.ServerModelReplyContext(Of RelationshipTypeModel) = Await GetAsync(Of RelationshipTypeModel)("RelationshipType", Addr, UseMaster).ConfigureAwait(False)
         Return Reply
     End Function
     Public Async Function UpdateRelationshipTypeAsync(ByVal RelationshipTypeModel As RelationshipTypeModel, Optional ByVal UseMaster As Boolean = False) As Task(Of ServerReplyContext)
@@ -152,7 +152,7 @@ Public Class RelationshipTypeProxy
     Public Async Function GetRelationshipTypeToSyncAsync(ByVal LastSyncDateTime As Date, ByVal Offset As Integer, ByVal Take As Integer, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelListReplyContext(Of syncRelationshipTypeModel))
         ' The validation result, False when the table was just created or rebuilt, is passed on to
         ' GetToSyncAsync.
-        Dim RC As Core.ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
+        Dim RC As Xperios.Core.ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
         If RC.Success Then
             Dim ReplyItem As ServerLKModelListReplyContext(Of syncRelationshipTypeModel) = Await GetToSyncAsync(Of syncRelationshipTypeModel)("RelationshipType", RC.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
             Return ReplyItem
@@ -168,7 +168,7 @@ Public Class RelationshipTypeProxy
     End Function
 
     Public Async Function UpdateRelationshipTypeListToSyncAsync(ByVal RecordInSync As Boolean, ByVal syncRelationshipTypeModels As List(Of Models.syncRelationshipTypeModel), Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of ServerReplyContext)
-        Dim RC As Core.ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
+        Dim RC As Xperios.Core.ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
         If Not RC.Success Then
             Return RC.ToServerReplyContext()
         End If
@@ -275,7 +275,7 @@ Public Class RelationshipTypeProxy
     End Function
 
     Public Async Function DeleteRelationshipTypeToSyncAsync(ByVal RecordInSync As Boolean, ByVal RelationshipType As Guid, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of ServerReplyContext)
-        Dim RC As Core.ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
+        Dim RC As Xperios.Core.ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
         If Not RC.Success Then
             Return RC.ToServerReplyContext()
         End If
@@ -317,7 +317,7 @@ Public Class RelationshipTypeProxy
     End Function
 
     Public Async Function DeleteRelationshipTypeListToSyncAsync(ByVal RecordInSync As Boolean, syncRelationshipTypeGuids As List(Of Guid), Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of ServerReplyContext)
-        Dim RC As Core.ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
+        Dim RC As Xperios.Core.ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
         If Not RC.Success Then
             Return RC.ToServerReplyContext()
         End If
@@ -368,7 +368,7 @@ Public Class RelationshipTypeProxy
     '*************************************************************************
     Public Async Function RelationshipTypeLookupAsync(Optional ByVal Predicate As String = "", Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of Models.ServerLKModelListReplyContext(Of Models.LKRelationshipTypeModel))
         Dim ReplyItem As New Models.ServerLKModelListReplyContext(Of Models.LKRelationshipTypeModel)
-        Dim RC As Core.ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
+        Dim RC As Xperios.Core.ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
         Dim TableName As String = "tblRelationshipType"
         If UseMasterDatabase Then
             TableName &= "Master"
@@ -413,7 +413,7 @@ Public Class RelationshipTypeProxy
     End Function
 
     Public Async Function RelationshipTypeLookupItemAsync(ByVal ID As Guid, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of Models.ServerLKModelReplyContext(Of Models.LKRelationshipTypeModel))
-        Dim RC As Core.ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
+        Dim RC As Xperios.Core.ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
         If Not RC.Success Then
             Return RC.ToServerReplyContext()
         End If

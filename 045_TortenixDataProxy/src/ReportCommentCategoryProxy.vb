@@ -17,8 +17,8 @@ Public Class ReportCommentCategoryProxy
     ''' ReplyObject is True when the table already existed at the current version. It is False when
     ''' this call created or recreated it.
     ''' </summary>
-    Public Function ValidateLocalTable(Optional UseMasterDatabase As Boolean = False) As Tortenix.Core.ServerObjectReplyContext(Of Boolean)
-        Dim RC As New Tortenix.Core.ServerObjectReplyContext(Of Boolean)
+    Public Function ValidateLocalTable(Optional UseMasterDatabase As Boolean = False) As Tortenix.Xperios.Core.ServerObjectReplyContext(Of Boolean)
+        Dim RC As New Tortenix.Xperios.Core.ServerObjectReplyContext(Of Boolean)
         RC.ReplyObject = True
         Dim TableName As String = "tblReportCommentCategory"
         If UseMasterDatabase = True Then
@@ -108,16 +108,16 @@ Public Class ReportCommentCategoryProxy
 #End Region
 #Region "Sync Methods"
 #Region "Server Data Methods"
-    Public Async Function GetReportCommentCategoryListAsync(IncludeArchive As Boolean, Offset As Integer, Take As Integer, Optional UseMaster As Boolean = False) As Task(Of Tortenix.Core.ServerModelListReplyContext(Of ReportCommentCategoryModel))
+    Public Async Function GetReportCommentCategoryListAsync(IncludeArchive As Boolean, Offset As Integer, Take As Integer, Optional UseMaster As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of ReportCommentCategoryModel))
         ' The values are sent as a query string. Booleans format as True or False.
         Dim Predicate = String.Format("IncludeArchive={0}&Offset={1}&Take={2}", IncludeArchive, Offset, Take)
         Return Await GetListAsync(Of ReportCommentCategoryModel)("ReportCommentCategory/GetReportCommentCategoryListAsync", Predicate, UseMaster).ConfigureAwait(False)
     End Function
-    Public Async Function GetReportCommentCategoryAsync(ReportCommentCategory As Guid, Optional UseMaster As Boolean = False) As Task(Of Tortenix.Core.ServerModelReplyContext(Of ReportCommentCategoryModel))
+    Public Async Function GetReportCommentCategoryAsync(ReportCommentCategory As Guid, Optional UseMaster As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerModelReplyContext(Of ReportCommentCategoryModel))
         Dim Predicate = String.Format("ReportCommentCategory={0}", ReportCommentCategory)
         Return Await GetAsync(Of ReportCommentCategoryModel)("ReportCommentCategory", Predicate, UseMaster).ConfigureAwait(False)
     End Function
-    Public Async Function UpdateReportCommentCategoryAsync(ReportCommentCategoryModel As ReportCommentCategoryModel, Optional UseMaster As Boolean = False) As Task(Of Tortenix.Core.ServerReplyContext)
+    Public Async Function UpdateReportCommentCategoryAsync(ReportCommentCategoryModel As ReportCommentCategoryModel, Optional UseMaster As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Dim RC = Await UpdateAsync(Of ReportCommentCategoryModel)("ReportCommentCategory", ReportCommentCategoryModel, UseMaster).ConfigureAwait(False)
         ' Changes are accepted only after a successful server update. After a failure the model
         ' keeps its pending changes and can be sent again.
@@ -151,7 +151,7 @@ Public Class ReportCommentCategoryProxy
     End Function
     Public Async Function UpdateReportCommentCategoryToSyncAsync(RecordInSync As Boolean,
                                                 syncReportCommentCategoryModel As Tortenix.Models.syncReportCommentCategoryModel,
-                                                Optional UseMasterDatabase As Boolean = False) As Task(Of Tortenix.Core.ServerReplyContext)
+                                                Optional UseMasterDatabase As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Dim syncList = New List(Of Tortenix.Models.syncReportCommentCategoryModel)
         syncList.Add(syncReportCommentCategoryModel)
         ' A single record is wrapped in a list so it follows the same insert-or-update path and
@@ -160,7 +160,7 @@ Public Class ReportCommentCategoryProxy
     End Function
     Public Async Function UpdateReportCommentCategoryListToSyncAsync(RecordInSync As Boolean,
                                                 syncReportCommentCategoryModels As List(Of Tortenix.Models.syncReportCommentCategoryModel),
-                                                Optional UseMasterDatabase As Boolean = False) As Task(Of Tortenix.Core.ServerReplyContext)
+                                                Optional UseMasterDatabase As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
         Dim ValidateReply = ValidateLocalTable(UseMasterDatabase)
         If Not ValidateReply.Success Then
@@ -183,7 +183,7 @@ Public Class ReportCommentCategoryProxy
         Dim NewCMD As New Microsoft.Data.Sqlite.SqliteCommand("Insert into " & TableName & "([ReportCommentCategory],[CategoryDsc],[Archive],[ModifiedDateTime],[LastSyncDateTime],[RecordDeleted]) values (@ReportCommentCategory,@CategoryDsc,@Archive,@ModifiedDateTime,@LastSyncDateTime,0)", LocalDatabase.LocalDatabaseConnection)
         NewCMD.CommandType = CommandType.Text
 
-        Dim RC As New Tortenix.Core.ServerReplyContext
+        Dim RC As New Tortenix.Xperios.Core.ServerReplyContext
         Try
             For Each syncReportCommentCategoryModel In syncReportCommentCategoryModels
                 Dim recordInDB As Boolean = False
@@ -278,7 +278,7 @@ Public Class ReportCommentCategoryProxy
     End Function
     Public Async Function DeleteReportCommentCategoryToSyncAsync(RecordInSync As Boolean,
                                                 ReportCommentCategory As System.Guid,
-                                                Optional UseMasterDatabase As Boolean = False) As Task(Of Tortenix.Core.ServerReplyContext)
+                                                Optional UseMasterDatabase As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
         Dim ValidateReply = ValidateLocalTable(UseMasterDatabase)
         If Not ValidateReply.Success Then
@@ -288,7 +288,7 @@ Public Class ReportCommentCategoryProxy
         If UseMasterDatabase Then
             TableName = TableName & "Master"
         End If
-        Dim RC As New Tortenix.Core.ServerReplyContext
+        Dim RC As New Tortenix.Xperios.Core.ServerReplyContext
         ' When the server already reflects the deletion, the row is removed. Otherwise it stays
         ' with RecordDeleted = 1, which the lookup queries filter out. An id not in the table
         ' changes no rows and gives no error.
@@ -326,7 +326,7 @@ Public Class ReportCommentCategoryProxy
     End Function
     Public Async Function DeleteReportCommentCategoryListToSyncAsync(RecordInSync As Boolean,
                                                 syncReportCommentCategoryGuids As List(Of System.Guid),
-                                                Optional UseMasterDatabase As Boolean = False) As Task(Of Tortenix.Core.ServerReplyContext)
+                                                Optional UseMasterDatabase As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
         Dim ValidateReply = ValidateLocalTable(UseMasterDatabase)
         If Not ValidateReply.Success Then
@@ -346,7 +346,7 @@ Public Class ReportCommentCategoryProxy
             End If
             guildList = guildList & "'" & R.ToString & "'"
         Next
-        Dim RC As New Tortenix.Core.ServerReplyContext
+        Dim RC As New Tortenix.Xperios.Core.ServerReplyContext
         ' This follows the same rule as the single delete: a hard delete when in sync, otherwise a
         ' soft-delete flag on every listed row.
         If RecordInSync Then

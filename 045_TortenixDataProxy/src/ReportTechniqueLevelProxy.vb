@@ -17,7 +17,7 @@ Public Class ReportTechniqueLevelProxy
     ''' The key is stored on the base proxy for the server calls below.
     ''' </summary>
     Public Sub New(ByVal APIKey As String)
-        MyBase.APIKey() = APIKey
+        MyBase.APIKey = APIKey
     End Sub
 
     ''' <summary>

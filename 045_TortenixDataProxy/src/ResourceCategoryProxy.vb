@@ -150,13 +150,13 @@ Public Class ResourceCategoryProxy
             TableName += "Master"
         End If
 
-        Dim CheckCommand As New SqliteCommand("Select [ResourceCategory] from " & TableName & " where ResourceCategory = @ResourceCategory", Tortenix.Core.LocalDatabase.LocalDatabaseConnection)
+        Dim CheckCommand As New SqliteCommand("Select [ResourceCategory] from " & TableName & " where ResourceCategory = @ResourceCategory", LocalDatabase.LocalDatabaseConnection)
         CheckCommand.CommandType = CommandType.Text
 
-        Dim UpdateCommand As New SqliteCommand("Update " & TableName & " Set [ResourceCategory] = @ResourceCategory,[ResourceCategoryDsc] = @ResourceCategoryDsc,[ResourceCategoryType] = @ResourceCategoryType,[Archive] = @Archive,[ModifiedDateTime] = @ModifiedDateTime, [LastSyncDateTime] = @LastSyncDateTime Where  [ResourceCategory]= @ResourceCategory", Tortenix.Core.LocalDatabase.LocalDatabaseConnection)
+        Dim UpdateCommand As New SqliteCommand("Update " & TableName & " Set [ResourceCategory] = @ResourceCategory,[ResourceCategoryDsc] = @ResourceCategoryDsc,[ResourceCategoryType] = @ResourceCategoryType,[Archive] = @Archive,[ModifiedDateTime] = @ModifiedDateTime, [LastSyncDateTime] = @LastSyncDateTime Where  [ResourceCategory]= @ResourceCategory", LocalDatabase.LocalDatabaseConnection)
         UpdateCommand.CommandType = CommandType.Text
 
-        Dim InsertCommand As New SqliteCommand("Insert into " & TableName & "([ResourceCategory],[ResourceCategoryDsc],[ResourceCategoryType],[Archive],[ModifiedDateTime],[LastSyncDateTime],[RecordDeleted]) values (@ResourceCategory,@ResourceCategoryDsc,@ResourceCategoryType,@Archive,@ModifiedDateTime,@LastSyncDateTime,0)", Tortenix.Core.LocalDatabase.LocalDatabaseConnection)
+        Dim InsertCommand As New SqliteCommand("Insert into " & TableName & "([ResourceCategory],[ResourceCategoryDsc],[ResourceCategoryType],[Archive],[ModifiedDateTime],[LastSyncDateTime],[RecordDeleted]) values (@ResourceCategory,@ResourceCategoryDsc,@ResourceCategoryType,@Archive,@ModifiedDateTime,@LastSyncDateTime,0)", LocalDatabase.LocalDatabaseConnection)
         InsertCommand.CommandType = CommandType.Text
 
         Dim ContextRet As New ServerReplyContext
@@ -256,7 +256,7 @@ Public Class ResourceCategoryProxy
 
         If (RecordInSync = True) Then
             'remove the record from the local table.
-            Dim DeleteCommand As New SqliteCommand("Delete from " & TableName & " where [ResourceCategory] = @ResourceCategory", Tortenix.Core.LocalDatabase.LocalDatabaseConnection)
+            Dim DeleteCommand As New SqliteCommand("Delete from " & TableName & " where [ResourceCategory] = @ResourceCategory", LocalDatabase.LocalDatabaseConnection)
             Try
                 DeleteCommand.CommandType = CommandType.Text
                 DeleteCommand.Parameters.AddWithValue("@ResourceCategory", ResourceCategory.ToString())
@@ -271,7 +271,7 @@ Public Class ResourceCategoryProxy
 
         Else
             'Instead flag the record as deleted
-            Dim DeleteCommand As New SqliteCommand("Update " & TableName & " Set RecordDeleted = 1 where [ResourceCategory] = @ResourceCategory", Tortenix.Core.LocalDatabase.LocalDatabaseConnection)
+            Dim DeleteCommand As New SqliteCommand("Update " & TableName & " Set RecordDeleted = 1 where [ResourceCategory] = @ResourceCategory", LocalDatabase.LocalDatabaseConnection)
             Try
                 DeleteCommand.CommandType = CommandType.Text
                 DeleteCommand.Parameters.AddWithValue("@ResourceCategory", ResourceCategory.ToString())
@@ -315,7 +315,7 @@ Public Class ResourceCategoryProxy
 
         If (RecordInSync = True) Then
             'remove the record from the local table.
-            Dim DeleteCommand As New SqliteCommand("Delete from " & TableName & " where [ResourceCategory] In (" & InList & ")", Tortenix.Core.LocalDatabase.LocalDatabaseConnection)
+            Dim DeleteCommand As New SqliteCommand("Delete from " & TableName & " where [ResourceCategory] In (" & InList & ")", LocalDatabase.LocalDatabaseConnection)
             Try
                 DeleteCommand.CommandType = CommandType.Text
                 Await DeleteCommand.ExecuteNonQueryAsync
@@ -329,7 +329,7 @@ Public Class ResourceCategoryProxy
 
         Else
             'Instead flag the record as deleted
-            Dim DeleteCommand As New SqliteCommand("Update " & TableName & " Set RecordDeleted = 1 where [ResourceCategory] In (" & InList & ")", Tortenix.Core.LocalDatabase.LocalDatabaseConnection)
+            Dim DeleteCommand As New SqliteCommand("Update " & TableName & " Set RecordDeleted = 1 where [ResourceCategory] In (" & InList & ")", LocalDatabase.LocalDatabaseConnection)
             Try
                 DeleteCommand.CommandType = CommandType.Text
                 Await DeleteCommand.ExecuteNonQueryAsync
@@ -365,7 +365,7 @@ Public Class ResourceCategoryProxy
                 comm += " where (" + Predicate + ") and " & TableName & ".RecordDeleted = 0 " & OrderBy
             End If
 
-            Dim cmd As New SqliteCommand(comm, Tortenix.Core.LocalDatabase.LocalDatabaseConnection)
+            Dim cmd As New SqliteCommand(comm, LocalDatabase.LocalDatabaseConnection)
             Try
                 cmd.CommandType = CommandType.Text
                 Using sdr As SqliteDataReader = Await cmd.ExecuteReaderAsync()
@@ -400,7 +400,7 @@ Public Class ResourceCategoryProxy
                 TableName += "Master"
             End If
             Dim ModelList As New ServerLKModelReplyContext(Of LKResourceCategoryModel)
-            Dim cmd As New SqliteCommand(String.Format(Me.LookupSQL(UseMasterDatabase) & " where ResourceCategory = '{0}' and " & TableName & ".RecordDeleted=0 ", ID.ToString), Tortenix.Core.LocalDatabase.LocalDatabaseConnection)
+            Dim cmd As New SqliteCommand(String.Format(Me.LookupSQL(UseMasterDatabase) & " where ResourceCategory = '{0}' and " & TableName & ".RecordDeleted=0 ", ID.ToString), LocalDatabase.LocalDatabaseConnection)
             Try
                 cmd.CommandType = CommandType.Text
                 Using sdr As SqliteDataReader = Await cmd.ExecuteReaderAsync()

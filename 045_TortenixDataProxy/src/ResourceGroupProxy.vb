@@ -24,13 +24,13 @@ Public Class ResourceGroupProxy
     End Sub
 
     Public Function ValidateLocalTable(Optional ByVal UseMasterDatabase As Boolean = False) As ServerObjectReplyContext(Of Boolean)
-        Dim scReturn As New Core.ServerObjectReplyContext(Of Boolean) With {
+        Dim scReturn As New Xperios.Core.ServerObjectReplyContext(Of Boolean) With {
             .ReplyObject = True
         }
 
-        Dim scResult As Core.ServerObjectReplyContext(Of Integer)
-        Dim scTableResult As Core.ServerObjectReplyContext(Of Boolean)
-        Dim scSQL As Core.ServerReplyContext
+        Dim scResult As Xperios.Core.ServerObjectReplyContext(Of Integer)
+        Dim scTableResult As Xperios.Core.ServerObjectReplyContext(Of Boolean)
+        Dim scSQL As Xperios.Core.ServerReplyContext
 
         Dim sTablename As String = "tblResourceGroup"
         ' Every method repeats this naming rule: the Master flag selects a separate table with
@@ -192,8 +192,8 @@ Public Class ResourceGroupProxy
         Return Await GetListAsync(Of ResourceGroupModel)("ResourceGroup/GetResourceGroupByResourceCategoryAsync", sURLSegment, UseMaster).ConfigureAwait(False)
     End Function
 
-    Public Async Function UpdateResourceGroupAsync(ByVal ResourceGroupModel As ResourceGroupModel, Optional ByVal UseMaster As Boolean = False) As Task(Of Core.ServerReplyContext)
-        Dim cmd As Core.ServerReplyContext = Await UpdateAsync(Of ResourceGroupModel)("ResourceGroup", ResourceGroupModel, UseMaster).ConfigureAwait(False)
+    Public Async Function UpdateResourceGroupAsync(ByVal ResourceGroupModel As ResourceGroupModel, Optional ByVal UseMaster As Boolean = False) As Task(Of Xperios.Core.ServerReplyContext)
+        Dim cmd As Xperios.Core.ServerReplyContext = Await UpdateAsync(Of ResourceGroupModel)("ResourceGroup", ResourceGroupModel, UseMaster).ConfigureAwait(False)
         ' Changes are accepted only after the server reports success, so a failed update
         ' leaves the model's state as it was.
         If cmd.Success Then
@@ -217,16 +217,16 @@ Public Class ResourceGroupProxy
 
     End Function
 
-    Public Async Function UpdateResourceGroupToSyncAsync(ByVal RecordInSync As Boolean, ByVal syncResourceGroupModel As syncResourceGroupModel, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of Core.ServerReplyContext)
+    Public Async Function UpdateResourceGroupToSyncAsync(ByVal RecordInSync As Boolean, ByVal syncResourceGroupModel As syncResourceGroupModel, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of Xperios.Core.ServerReplyContext)
         ' A single model is wrapped in a list so it follows the same upsert path as a batch.
         Return Await UpdateResourceGroupListToSyncAsync(RecordInSync, New List(Of syncResourceGroupModel) From {syncResourceGroupModel}, UseMasterDatabase)
     End Function
 
-    Public Async Function UpdateResourceGroupListToSyncAsync(ByVal RecordInSync As Boolean, ByVal syncResourceGroupModels As List(Of syncResourceGroupModel), Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of Core.ServerReplyContext)
-        Dim scReturn As New Core.ServerReplyContext
+    Public Async Function UpdateResourceGroupListToSyncAsync(ByVal RecordInSync As Boolean, ByVal syncResourceGroupModels As List(Of syncResourceGroupModel), Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of Xperios.Core.ServerReplyContext)
+        Dim scReturn As New Xperios.Core.ServerReplyContext
 
 
-        Dim scResult As Core.ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
+        Dim scResult As Xperios.Core.ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
 
         If Not scResult.Success Then
             scReturn = scResult.ToServerReplyContext
@@ -247,7 +247,7 @@ Public Class ResourceGroupProxy
 
         SqliteCommandInsert.CommandType = CommandType.Text
 
-        scReturn = New Core.ServerReplyContext
+        scReturn = New Xperios.Core.ServerReplyContext
 
         Try
             ' No transaction wraps this loop. Rows written before a failing row stay written,
@@ -361,8 +361,8 @@ Public Class ResourceGroupProxy
 
     End Function
 
-    Public Async Function DeleteResourceGroupToSyncAsync(ByVal RecordInSync As Boolean, ByVal ResourceGroup As Guid, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of Core.ServerReplyContext)
-        Dim scResult As Core.ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
+    Public Async Function DeleteResourceGroupToSyncAsync(ByVal RecordInSync As Boolean, ByVal ResourceGroup As Guid, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of Xperios.Core.ServerReplyContext)
+        Dim scResult As Xperios.Core.ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
         If Not scResult.Success Then Return scResult.ToServerReplyContext
 
         Dim sTableName As String = "tblResourceGroup"
@@ -404,8 +404,8 @@ Public Class ResourceGroupProxy
         Return scReturn
     End Function
 
-    Public Async Function DeleteResourceGroupListToSyncAsync(ByVal RecordInSync As Boolean, ByVal syncResourceGroupGuids As List(Of Guid), Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of Core.ServerReplyContext)
-        Dim scResult As Core.ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
+    Public Async Function DeleteResourceGroupListToSyncAsync(ByVal RecordInSync As Boolean, ByVal syncResourceGroupGuids As List(Of Guid), Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of Xperios.Core.ServerReplyContext)
+        Dim scResult As Xperios.Core.ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
         If Not scResult.Success Then Return scResult.ToServerReplyContext
 
         Dim sTableName As String = "tblResourceGroup"
@@ -457,7 +457,7 @@ Public Class ResourceGroupProxy
 
     Public Async Function ResourceGroupLookupAsync(Optional ByVal Predicate As String = "", Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelListReplyContext(Of LKResourceGroupModel))
         Dim scReturn As New ServerLKModelListReplyContext(Of LKResourceGroupModel)
-        Dim scResult As Core.ServerObjectReplyContext(Of Boolean)
+        Dim scResult As Xperios.Core.ServerObjectReplyContext(Of Boolean)
         Dim sTableName As String = "tblResourceGroup"
         If UseMasterDatabase Then sTableName += "Master"
 
@@ -520,7 +520,7 @@ Public Class ResourceGroupProxy
     End Function
 
     Public Async Function ResourceGroupLookupItemAsync(ByVal ID As Guid, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of ServerLKModelReplyContext(Of LKResourceGroupModel))
-        Dim scResult As Core.ServerObjectReplyContext(Of Boolean)
+        Dim scResult As Xperios.Core.ServerObjectReplyContext(Of Boolean)
         Dim sTableName As String
 
         scResult = ValidateLocalTable(UseMasterDatabase)
@@ -559,7 +559,7 @@ Public Class ResourceGroupProxy
 
     Public Async Function ResourceGroupLookupByVATCodeAsync(ByVal VATCode As Guid, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of ServerModelListReplyContext(Of LKResourceGroupModel))
         Dim scReturn As New ServerModelListReplyContext(Of LKResourceGroupModel)
-        Dim scResult As Core.ServerObjectReplyContext(Of Boolean)
+        Dim scResult As Xperios.Core.ServerObjectReplyContext(Of Boolean)
         Dim sTableName As String
 
         scResult = ValidateLocalTable(UseMasterDatabase)
@@ -612,7 +612,7 @@ Public Class ResourceGroupProxy
 
     Public Async Function ResourceGroupLookupByLedgerCodeAsync(ByVal LedgerCode As Guid, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of ServerModelListReplyContext(Of LKResourceGroupModel))
         Dim scReturn As New ServerModelListReplyContext(Of LKResourceGroupModel)
-        Dim scResult As Core.ServerObjectReplyContext(Of Boolean)
+        Dim scResult As Xperios.Core.ServerObjectReplyContext(Of Boolean)
         Dim sTableName As String
 
         scResult = ValidateLocalTable(UseMasterDatabase)
@@ -661,7 +661,7 @@ Public Class ResourceGroupProxy
 
     Public Async Function ResourceGroupLookupByActivityRateAsync(ByVal ActivityRate As Guid, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of ServerModelListReplyContext(Of LKResourceGroupModel))
         Dim scReturn As New ServerModelListReplyContext(Of LKResourceGroupModel)
-        Dim scResult As Core.ServerObjectReplyContext(Of Boolean)
+        Dim scResult As Xperios.Core.ServerObjectReplyContext(Of Boolean)
         Dim sTableName As String
 
         scResult = ValidateLocalTable(UseMasterDatabase)
@@ -710,7 +710,7 @@ Public Class ResourceGroupProxy
 
     Public Async Function ResourceGroupLookupByResourceCategoryAsync(ByVal ResourceCategory As Guid, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of ServerModelListReplyContext(Of LKResourceGroupModel))
         Dim scReturn As New ServerModelListReplyContext(Of LKResourceGroupModel)
-        Dim scResult As Core.ServerObjectReplyContext(Of Boolean)
+        Dim scResult As Xperios.Core.ServerObjectReplyContext(Of Boolean)
         Dim sTableName As String
 
         scResult = ValidateLocalTable(UseMasterDatabase)

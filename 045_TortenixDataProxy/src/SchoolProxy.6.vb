@@ -11,18 +11,19 @@ Partial Public Class SchoolProxy
     ''' marked as failed.
     ''' </summary>
     Public Async Function SchoolLookupByAreaAsync(ByVal Area As Guid, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of ServerModelListReplyContext(Of LKSchoolModel))
+        Dim Result As ServerModelListReplyContext(Of LKSchoolModel)
 
         ' Success is only ever set to False in this method. A successful reply keeps the value
         ' the reply context starts with.
-        SchoolLookupByAreaAsync = New ServerModelListReplyContext(Of LKSchoolModel)
+        Result = New ServerModelListReplyContext(Of LKSchoolModel)
         Dim OperationResponse = ValidateLocalTable(UseMasterDatabase)
 
         If Not OperationResponse.Success Then
-            SchoolLookupByAreaAsync.Success = False
-            SchoolLookupByAreaAsync.ErrorContext = OperationResponse.ErrorContext
-            ' Exit Function returns the reply as built so far. It is marked failed, has an
+            Result.Success = False
+            Result.ErrorContext = OperationResponse.ErrorContext
+            ' Returning here gives the reply as built so far. It is marked failed, has an
             ' empty list, and no query is run.
-            Exit Function
+            Return Result
         End If
 
         Dim SchoolTable As String = "tblSchool"
@@ -52,33 +53,34 @@ Partial Public Class SchoolProxy
                 SQLCommand.Parameters.AddWithValue("@Area", Area.ToString)
                 Using DBReader As SqliteDataReader = Await SQLCommand.ExecuteReaderAsync()
                     While DBReader.Read()
-                        SchoolLookupByAreaAsync.ModelList.Add(ReadLookup(DBReader))
+                        Result.ModelList.Add(ReadLookup(DBReader))
                     End While
                 End Using
             Catch ex As Exception
-                SchoolLookupByAreaAsync.Success = False
-                SchoolLookupByAreaAsync.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
+                Result.Success = False
+                Result.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                 ' This is still inside the Using block, so the command text and parameters can
                 ' be recorded with the error.
-                SchoolLookupByAreaAsync.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(SQLCommand)
+                Result.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(SQLCommand)
             End Try
         End Using
 
-        Return SchoolLookupByAreaAsync
+        Return Result
     End Function
 
     ''' <summary>
     ''' Follows the same steps as SchoolLookupByAreaAsync, but filters on SchoolCategory.
     ''' </summary>
     Public Async Function SchoolLookupBySchoolCategoryAsync(ByVal SchoolCategory As Guid, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of ServerModelListReplyContext(Of LKSchoolModel))
+        Dim Result As ServerModelListReplyContext(Of LKSchoolModel)
 
-        SchoolLookupBySchoolCategoryAsync = New ServerModelListReplyContext(Of LKSchoolModel)
+        Result = New ServerModelListReplyContext(Of LKSchoolModel)
         Dim OperationResponse = ValidateLocalTable(UseMasterDatabase)
 
         If Not OperationResponse.Success Then
-            SchoolLookupBySchoolCategoryAsync.Success = False
-            SchoolLookupBySchoolCategoryAsync.ErrorContext = OperationResponse.ErrorContext
-            Exit Function
+            Result.Success = False
+            Result.ErrorContext = OperationResponse.ErrorContext
+            Return Result
         End If
 
         Dim SchoolTable As String = "tblSchool"
@@ -99,31 +101,32 @@ Partial Public Class SchoolProxy
                 SQLCommand.Parameters.AddWithValue("@SchoolCategory", SchoolCategory.ToString)
                 Using DBReader As SqliteDataReader = Await SQLCommand.ExecuteReaderAsync()
                     While DBReader.Read()
-                        SchoolLookupBySchoolCategoryAsync.ModelList.Add(ReadLookup(DBReader))
+                        Result.ModelList.Add(ReadLookup(DBReader))
                     End While
                 End Using
             Catch ex As Exception
-                SchoolLookupBySchoolCategoryAsync.Success = False
-                SchoolLookupBySchoolCategoryAsync.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
-                SchoolLookupBySchoolCategoryAsync.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(SQLCommand)
+                Result.Success = False
+                Result.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
+                Result.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(SQLCommand)
             End Try
         End Using
 
-        Return SchoolLookupBySchoolCategoryAsync
+        Return Result
     End Function
 
     ''' <summary>
     ''' Follows the same steps as SchoolLookupByAreaAsync, but filters on SchoolType.
     ''' </summary>
     Public Async Function SchoolLookupBySchoolTypeAsync(ByVal SchoolType As Guid, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of ServerModelListReplyContext(Of LKSchoolModel))
+        Dim Result As ServerModelListReplyContext(Of LKSchoolModel)
 
-        SchoolLookupBySchoolTypeAsync = New ServerModelListReplyContext(Of LKSchoolModel)
+        Result = New ServerModelListReplyContext(Of LKSchoolModel)
         Dim OperationResponse = ValidateLocalTable(UseMasterDatabase)
 
         If Not OperationResponse.Success Then
-            SchoolLookupBySchoolTypeAsync.Success = False
-            SchoolLookupBySchoolTypeAsync.ErrorContext = OperationResponse.ErrorContext
-            Exit Function
+            Result.Success = False
+            Result.ErrorContext = OperationResponse.ErrorContext
+            Return Result
         End If
 
         Dim SchoolTable As String = "tblSchool"
@@ -143,31 +146,32 @@ Partial Public Class SchoolProxy
                 SQLCommand.Parameters.AddWithValue("@SchoolType", SchoolType.ToString)
                 Using DBReader As SqliteDataReader = Await SQLCommand.ExecuteReaderAsync()
                     While DBReader.Read()
-                        SchoolLookupBySchoolTypeAsync.ModelList.Add(ReadLookup(DBReader))
+                        Result.ModelList.Add(ReadLookup(DBReader))
                     End While
                 End Using
             Catch ex As Exception
-                SchoolLookupBySchoolTypeAsync.Success = False
-                SchoolLookupBySchoolTypeAsync.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
-                SchoolLookupBySchoolTypeAsync.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(SQLCommand)
+                Result.Success = False
+                Result.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
+                Result.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(SQLCommand)
             End Try
         End Using
 
-        Return SchoolLookupBySchoolTypeAsync
+        Return Result
     End Function
 
     ''' <summary>
     ''' Follows the same steps as SchoolLookupByAreaAsync, but filters on LocalAuthority.
     ''' </summary>
     Public Async Function SchoolLookupByLocalAuthorityAsync(ByVal LocalAuthority As Guid, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of ServerModelListReplyContext(Of LKSchoolModel))
+        Dim Result As ServerModelListReplyContext(Of LKSchoolModel)
 
-        SchoolLookupByLocalAuthorityAsync = New ServerModelListReplyContext(Of LKSchoolModel)
+        Result = New ServerModelListReplyContext(Of LKSchoolModel)
         Dim OperationResponse = ValidateLocalTable(UseMasterDatabase)
 
         If Not OperationResponse.Success Then
-            SchoolLookupByLocalAuthorityAsync.Success = False
-            SchoolLookupByLocalAuthorityAsync.ErrorContext = OperationResponse.ErrorContext
-            Exit Function
+            Result.Success = False
+            Result.ErrorContext = OperationResponse.ErrorContext
+            Return Result
         End If
 
         Dim SchoolTable As String = "tblSchool"
@@ -187,17 +191,17 @@ Partial Public Class SchoolProxy
                 SQLCommand.Parameters.AddWithValue("@LocalAuthority", LocalAuthority.ToString)
                 Using DBReader As SqliteDataReader = Await SQLCommand.ExecuteReaderAsync()
                     While DBReader.Read()
-                        SchoolLookupByLocalAuthorityAsync.ModelList.Add(ReadLookup(DBReader))
+                        Result.ModelList.Add(ReadLookup(DBReader))
                     End While
                 End Using
             Catch ex As Exception
-                SchoolLookupByLocalAuthorityAsync.Success = False
-                SchoolLookupByLocalAuthorityAsync.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
-                SchoolLookupByLocalAuthorityAsync.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(SQLCommand)
+                Result.Success = False
+                Result.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
+                Result.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(SQLCommand)
             End Try
         End Using
 
-        Return SchoolLookupByLocalAuthorityAsync
+        Return Result
     End Function
 
 End Class

@@ -12,10 +12,10 @@ Partial Public Class ServiceTypeProxy
 #Region " Service Type List Lookups "
 
     Public Async Function ServiceTypeLookupByManagerAsync(ByVal Manager As System.Guid,
-                                                          Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of Tortenix.Core.ServerModelListReplyContext(Of Tortenix.Models.LKServiceTypeModel))
+                                                          Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Models.LKServiceTypeModel))
 
-        Dim SRC As New Tortenix.Core.ServerModelListReplyContext(Of Tortenix.Models.LKServiceTypeModel)
-        Dim VSR As Tortenix.Core.ServerObjectReplyContext(Of Boolean)
+        Dim SRC As New Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Models.LKServiceTypeModel)
+        Dim VSR As Tortenix.Xperios.Core.ServerObjectReplyContext(Of Boolean)
         Dim TableName As String
         Dim CmdStr As String
         Dim OrderBy As String
@@ -89,10 +89,10 @@ Partial Public Class ServiceTypeProxy
     End Function
 
     Public Async Function ServiceTypeLookupByAssistantManagerAsync(ByVal AssistantManager As System.Guid,
-                                                                   Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of Tortenix.Core.ServerModelListReplyContext(Of Tortenix.Models.LKServiceTypeModel))
+                                                                   Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Models.LKServiceTypeModel))
 
-        Dim SRC As New Tortenix.Core.ServerModelListReplyContext(Of Tortenix.Models.LKServiceTypeModel)
-        Dim VSR As Tortenix.Core.ServerObjectReplyContext(Of Boolean)
+        Dim SRC As New Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Models.LKServiceTypeModel)
+        Dim VSR As Tortenix.Xperios.Core.ServerObjectReplyContext(Of Boolean)
         Dim TableName As String
         Dim CmdStr As String
         Dim OrderBy As String
@@ -156,9 +156,9 @@ Partial Public Class ServiceTypeProxy
 
 #Region " Change Request Events "
 
-    Public Async Function SelectChangeRequestTaskAsync(ByVal UserID As System.Guid) As Task(Of Tortenix.Core.ServerModelListReplyContext(Of Tortenix.Models.ServiceType_ChangeRequestTaskModel))
+    Public Async Function SelectChangeRequestTaskAsync(ByVal UserID As System.Guid) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Models.ServiceType_ChangeRequestTaskModel))
 
-        Dim SRC As New Tortenix.Core.ServerModelListReplyContext(Of Tortenix.Models.ServiceType_ChangeRequestTaskModel)
+        Dim SRC As New Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Models.ServiceType_ChangeRequestTaskModel)
         Dim CmdStr As String
         Dim Cmd As SqliteCommand
 

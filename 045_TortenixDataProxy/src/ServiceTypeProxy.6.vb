@@ -17,7 +17,7 @@ Partial Public Class ServiceTypeProxy
     ''' in the batch are not undone by this method. An empty list skips the loop and returns the
     ''' fresh context unchanged.
     ''' </summary>
-    Public Async Function UpdateServiceTypeListToSyncAsync(ByVal RecordInSync As Boolean, ByVal syncServiceTypeModels As List(Of syncServiceTypeModel), Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of Core.ServerReplyContext)
+    Public Async Function UpdateServiceTypeListToSyncAsync(ByVal RecordInSync As Boolean, ByVal syncServiceTypeModels As List(Of syncServiceTypeModel), Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of Xperios.Core.ServerReplyContext)
 
         ' Validation runs before any command is built, so a failed check returns without touching
         ' the database.

@@ -25,9 +25,9 @@ Partial Public Class ServiceTypeProxy
   ''' Makes sure the local service type table exists with the current schema version, and records
   ''' that version in tblSyncTables.
   ''' </summary>
-  Public Function ValidateLocalTable(Optional UseMasterDatabase As Boolean = False) As Tortenix.Core.ServerObjectReplyContext(Of Boolean)
-    Dim ReplyContext As Tortenix.Core.ServerObjectReplyContext(Of Boolean)
-    ReplyContext = New Tortenix.Core.ServerObjectReplyContext(Of Boolean)
+  Public Function ValidateLocalTable(Optional UseMasterDatabase As Boolean = False) As Tortenix.Xperios.Core.ServerObjectReplyContext(Of Boolean)
+    Dim ReplyContext As Tortenix.Xperios.Core.ServerObjectReplyContext(Of Boolean)
+    ReplyContext = New Tortenix.Xperios.Core.ServerObjectReplyContext(Of Boolean)
 
     ReplyContext.ReplyObject = True
 
@@ -50,7 +50,7 @@ Partial Public Class ServiceTypeProxy
     Dim LatestVersionNo As Integer = 19
     '===========================================================================
 
-    Dim VersionRC As Tortenix.Core.ServerObjectReplyContext(Of Integer)
+    Dim VersionRC As Tortenix.Xperios.Core.ServerObjectReplyContext(Of Integer)
     VersionRC = Tortenix.DataProxy.LocalDatabase.GetLocalObjectVersionNo(TableName)
 
     ' On a failed version lookup, nothing is added to ValidatedObjectList, so the next call tries
@@ -60,7 +60,7 @@ Partial Public Class ServiceTypeProxy
       Return ReplyContext
     End If
 
-    Dim TableExistanceRC As Tortenix.Core.ServerObjectReplyContext(Of Boolean)
+    Dim TableExistanceRC As Tortenix.Xperios.Core.ServerObjectReplyContext(Of Boolean)
     TableExistanceRC = Tortenix.DataProxy.LocalDatabase.TableExists(TableName)
     If TableExistanceRC.Success = False Then
       ' A failed existence check also returns before the table is marked validated.
@@ -73,7 +73,7 @@ Partial Public Class ServiceTypeProxy
     ' forces every local copy to be dropped and recreated, which discards all cached rows.
     If VersionRC.ReplyObject <> LatestVersionNo OrElse TableExistanceRC.ReplyObject = False Then
       If TableExistanceRC.ReplyObject = True Then
-        Dim ReplyContext1 As Tortenix.Core.ServerReplyContext
+        Dim ReplyContext1 As Tortenix.Xperios.Core.ServerReplyContext
         ReplyContext1 = Tortenix.DataProxy.LocalDatabase.ExecuteLocalSQL("Drop table " & TableName & "")
         ' If the drop fails, the method returns before any CREATE runs. The old table stays, and
         ' the name is not marked validated.
@@ -301,7 +301,7 @@ Partial Public Class ServiceTypeProxy
 
 #Region "Change Request"
 
-  Public Async Function SelectChangeRequestTasksAsync(ByVal UserID As Guid, Optional ByVal UseMaster As Boolean = False) As Task(Of Tortenix.Core.ServerModelListReplyContext(Of Tortenix.Models.ServiceType_SelectChangeRequestTasksModel))
+  Public Async Function SelectChangeRequestTasksAsync(ByVal UserID As Guid, Optional ByVal UseMaster As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Models.ServiceType_SelectChangeRequestTasksModel))
     ' The Guid is formatted with its default hyphenated form, giving criteria such as "UserID="
     ' followed by the 36-character GUID text.
     Dim criteria As String = String.Format("UserID={0}", UserID)
@@ -314,7 +314,7 @@ Partial Public Class ServiceTypeProxy
 
 #Region "Books On Line Availability"
 
-  Public Async Function SelectOnLineAvailabilityAsync(Optional ByVal UseMaster As Boolean = False) As Task(Of Tortenix.Core.ServerModelListReplyContext(Of Tortenix.Models.ServiceType_SelectOnLineAvailabilityModel))
+  Public Async Function SelectOnLineAvailabilityAsync(Optional ByVal UseMaster As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Models.ServiceType_SelectOnLineAvailabilityModel))
     ' Empty criteria, so the server request carries no filter.
     Dim criteria As String = String.Format("")
     Return Await MyBase.GetListAsync(Of Tortenix.Models.ServiceType_SelectOnLineAvailabilityModel)("ServiceType/SelectOnLineAvailabilityAsync", criteria, UseMaster).ConfigureAwait(False)

@@ -261,11 +261,11 @@ left join tblDLInvoice on tblDLInvoice.TransID=tblStudyMember.InvoiceTransID", U
         Return Await Me.GetListAsync(Of Tortenix.Models.StudyMember_SelectReInvitesModel)("StudyMember/SelectReInvitesAsync", queryString, UseMaster).ConfigureAwait(False)
     End Function
 
-    Public Async Function GetStudyMemberListAsync(ByVal IncludeArchive As Boolean, ByVal Offset As Integer, ByVal Take As Integer, Optional ByVal UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of Tortenix.Models.StudyMemberModel))
+    Public Async Function GetStudyMemberListAsync(ByVal IncludeArchive As Boolean, ByVal Offset As Integer, ByVal Take As Integer, Optional ByVal UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of Tortenix.Xperios.Models.StudyMemberModel))
         ' IncludeArchive formats as "True" or "False". Offset and Take are passed through
         ' unchanged, so paging bounds are left to the server.
         Dim queryString As String = String.Format("IncludeArchive={0}&Offset={1}&Take={2}", IncludeArchive, Offset, Take)
-        Return Await Me.GetListAsync(Of Tortenix.Models.StudyMemberModel)("StudyMember/GetStudyMemberListAsync", queryString, UseMaster).ConfigureAwait(False)
+        Return Await Me.GetListAsync(Of Tortenix.Xperios.Models.StudyMemberModel)("StudyMember/GetStudyMemberListAsync", queryString, UseMaster).ConfigureAwait(False)
     End Function
 
 End Class

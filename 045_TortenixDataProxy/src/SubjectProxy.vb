@@ -47,7 +47,7 @@ Public Class SubjectProxy
             If vVersionSRC.ReplyObject <> vExpectedVersion OrElse
                    vExistsSRC.ReplyObject = False Then
                 If vExistsSRC.ReplyObject = True Then
-                    Dim vSRC2 As Tortenix.Core.ServerReplyContext = LocalDatabase.ExecuteLocalSQL("Drop table " & vTable & "")
+                    Dim vSRC2 As Tortenix.Xperios.Core.ServerReplyContext = LocalDatabase.ExecuteLocalSQL("Drop table " & vTable & "")
                     If vSRC2.Success = False Then
                         vSRC.Success = False
                         vSRC.ErrorContext = vSRC2.ErrorContext

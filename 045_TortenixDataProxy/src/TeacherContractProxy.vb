@@ -100,7 +100,7 @@ Public Class TeacherContractProxy
     Public Async Function GetTeacherContractListAsync(IncludeArchive As Boolean,
                                                       Offset As Integer,
                                                       Take As Integer,
-                                                      Optional UseMaster As Boolean = False) As Task(Of Core.ServerModelListReplyContext(Of TeacherContractModel))
+                                                      Optional UseMaster As Boolean = False) As Task(Of Xperios.Core.ServerModelListReplyContext(Of TeacherContractModel))
 
         Dim Parameters As String = String.Format("IncludeArchive={0}&Offset={1}&Take={2}", IncludeArchive, Offset, Take)
         Return Await GetListAsync(Of TeacherContractModel)("TeacherContract/GetTeacherContractListAsync",
@@ -110,14 +110,14 @@ Public Class TeacherContractProxy
 
     Public Async Function GetTeacherContractAsync(TeacherContract As Guid,
                                                             TeacherContractDependantsMask As Integer,
-                                                      Optional UseMaster As Boolean = False) As Task(Of Core.ServerModelReplyContext(Of TeacherContractModel))
+                                                      Optional UseMaster As Boolean = False) As Task(Of Xperios.Core.ServerModelReplyContext(Of TeacherContractModel))
 
         Dim Parameters As String = String.Format("TeacherContract={0}&TeacherContractDependantsMask={1}", TeacherContract, TeacherContractDependantsMask)
         Return Await GetAsync(Of TeacherContractModel)("TeacherContract", Parameters, UseMaster).ConfigureAwait(False)
     End Function
 
     Public Async Function UpdateTeacherContractAsync(TeacherContractModel As TeacherContractModel,
-                                         Optional UseMaster As Boolean = False) As Task(Of Core.ServerReplyContext)
+                                         Optional UseMaster As Boolean = False) As Task(Of Xperios.Core.ServerReplyContext)
         Dim src = Await UpdateAsync(Of TeacherContractModel)("TeacherContract", TeacherContractModel, UseMaster).ConfigureAwait(False)
         If src.Success Then TeacherContractModel.AcceptAllChanges()
 

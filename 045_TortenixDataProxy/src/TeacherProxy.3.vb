@@ -17,45 +17,57 @@ Partial Public Class TeacherProxy
 	''' data the server includes and is sent as a decimal number, so a mask of 5 is sent as "5".
 	''' </summary>
 	Public Async Function GetTeacherByPayReferenceAsync(PayReference As String, TeacherDependantsMask As Integer, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of TeacherModel))
+		Dim Result As ServerModelListReplyContext(Of TeacherModel)
 		Dim request As String
 		request = $"PayReference={PayReference}&TeacherDependantsMask={TeacherDependantsMask}"
 		' ConfigureAwait(False) lets the rest of this method run off the caller's context, so
 		' a caller that blocks on the task does not deadlock. The route text must match the
 		' server's action, not this method's name.
-		GetTeacherByPayReferenceAsync = Await Me.GetListAsync(Of TeacherModel)("Teacher/GetTeacherByPayReferenceAsync", request, UseMaster).ConfigureAwait(False)
+		Result = Await Me.GetListAsync(Of TeacherModel)("Teacher/GetTeacherByPayReferenceAsync", request, UseMaster).ConfigureAwait(False)
+		Return Result
 	End Function
 
 	Public Async Function GetTeacherByContactNameContactIDAsync(ContactName As String, ContactID As Guid, TeacherDependantsMask As Integer, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of TeacherModel))
+		Dim Result As ServerModelListReplyContext(Of TeacherModel)
 		Dim request As String
 		' A Guid is interpolated in its 36-character hyphenated form.
 		request = $"ContactName={ContactName}&ContactID={ContactID}&TeacherDependantsMask={TeacherDependantsMask}"
-		GetTeacherByContactNameContactIDAsync = Await Me.GetListAsync(Of TeacherModel)("Teacher/GetTeacherByContactNameContactIDAsync", request, UseMaster).ConfigureAwait(False)
+		Result = Await Me.GetListAsync(Of TeacherModel)("Teacher/GetTeacherByContactNameContactIDAsync", request, UseMaster).ConfigureAwait(False)
+		Return Result
 	End Function
 
 	Public Async Function GetTeacherByPostCodeAsync(PostCode As String, TeacherDependantsMask As Integer, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of TeacherModel))
+		Dim Result As ServerModelListReplyContext(Of TeacherModel)
 		Dim request As String
 		request = $"PostCode={PostCode}&TeacherDependantsMask={TeacherDependantsMask}"
-		GetTeacherByPostCodeAsync = Await Me.GetListAsync(Of TeacherModel)("Teacher/GetTeacherByPostCodeAsync", request, UseMaster).ConfigureAwait(False)
+		Result = Await Me.GetListAsync(Of TeacherModel)("Teacher/GetTeacherByPostCodeAsync", request, UseMaster).ConfigureAwait(False)
+		Return Result
 	End Function
 
 	Public Async Function GetTeacherByZendevioContactIDAsync(ZendevioContactID As Guid, TeacherDependantsMask As Integer, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of TeacherModel))
+		Dim Result As ServerModelListReplyContext(Of TeacherModel)
 		Dim request As String
 		' UseMaster is passed through unchanged and defaults to False when the caller omits
 		' it.
 		request = $"ZendevioContactID={ZendevioContactID}&TeacherDependantsMask={TeacherDependantsMask}"
-		GetTeacherByZendevioContactIDAsync = Await Me.GetListAsync(Of TeacherModel)("Teacher/GetTeacherByZendevioContactIDAsync", request, UseMaster).ConfigureAwait(False)
+		Result = Await Me.GetListAsync(Of TeacherModel)("Teacher/GetTeacherByZendevioContactIDAsync", request, UseMaster).ConfigureAwait(False)
+		Return Result
 	End Function
 
 	Public Async Function GetTeacherByTownAsync(Town As String, TeacherDependantsMask As Integer, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of TeacherModel))
+		Dim Result As ServerModelListReplyContext(Of TeacherModel)
 		Dim request As String
 		request = $"Town={Town}&TeacherDependantsMask={TeacherDependantsMask}"
-		GetTeacherByTownAsync = Await Me.GetListAsync(Of TeacherModel)("Teacher/GetTeacherByTownAsync", request, UseMaster).ConfigureAwait(False)
+		Result = Await Me.GetListAsync(Of TeacherModel)("Teacher/GetTeacherByTownAsync", request, UseMaster).ConfigureAwait(False)
+		Return Result
 	End Function
 
 	Public Async Function GetTeacherByEmailAsync(Email As String, TeacherDependantsMask As Integer, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of TeacherModel))
+		Dim Result As ServerModelListReplyContext(Of TeacherModel)
 		Dim request As String
 		request = $"Email={Email}&TeacherDependantsMask={TeacherDependantsMask}"
-		GetTeacherByEmailAsync = Await Me.GetListAsync(Of TeacherModel)("Teacher/GetTeacherByEmailAsync", request, UseMaster).ConfigureAwait(False)
+		Result = Await Me.GetListAsync(Of TeacherModel)("Teacher/GetTeacherByEmailAsync", request, UseMaster).ConfigureAwait(False)
+		Return Result
 	End Function
 
 End Class

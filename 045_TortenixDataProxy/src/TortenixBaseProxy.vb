@@ -41,7 +41,7 @@ Public Class TortenixBaseProxy
 
     End Sub
 
-    Protected Overrides Function APIService(URL As String) As String
+    Protected Overridable Function APIService(URL As String) As String
         ' An empty URL falls back to the connection check endpoint.
         If URL = "" Then
             URL = "ConnectionManager/CheckConnection"
@@ -71,7 +71,7 @@ Public Class TortenixBaseProxy
     ''' Precedence: the master key when UseMasterDatabase is set, then this instance's APIKey, and
     ''' if that is empty the customer key.
     ''' </summary>
-    Protected Overrides Function GetAPIKey(UseMasterDatabase) As String
+    Protected Overloads Function GetAPIKey(UseMasterDatabase) As String
         If UseMasterDatabase Then
             Return ProxyHelper.MasterAPIKey
         Else
@@ -98,12 +98,12 @@ Public Class TortenixBaseProxy
     Protected Overridable Function TransformLookupSQL(SQL As String, UseMasterDatabase As Boolean) As String
         Return SQL
     End Function
-    Protected Friend Async Function GetToSyncAsync(Of L As Tortenix.Core.IBaseModel)(ObjectName As String, UseLastSyncDate As Boolean, LastSyncDateTime As Date, Offset As Integer, Take As Integer, UseMasterDatabase As Boolean) As Task(Of Models.ServerLKModelListReplyContext(Of L))
+    Protected Friend Async Function GetToSyncAsync(Of L As Tortenix.Xperios.Core.IBaseModel)(ObjectName As String, UseLastSyncDate As Boolean, LastSyncDateTime As Date, Offset As Integer, Take As Integer, UseMasterDatabase As Boolean) As Task(Of Models.ServerLKModelListReplyContext(Of L))
 
         Return Await GetToSyncAsync(Of L)(ObjectName, UseLastSyncDate, LastSyncDateTime, Offset, Take, UseMasterDatabase, Guid.Empty)
     End Function
 
-    Protected Friend Async Function GetToSyncAsync(Of L As Tortenix.Core.IBaseModel)(ObjectName As String, UseLastSyncDate As Boolean, LastSyncDateTime As Date, Offset As Integer, Take As Integer, UseMasterDatabase As Boolean, CustomerID As Guid) As Task(Of Models.ServerLKModelListReplyContext(Of L))
+    Protected Friend Async Function GetToSyncAsync(Of L As Tortenix.Xperios.Core.IBaseModel)(ObjectName As String, UseLastSyncDate As Boolean, LastSyncDateTime As Date, Offset As Integer, Take As Integer, UseMasterDatabase As Boolean, CustomerID As Guid) As Task(Of Models.ServerLKModelListReplyContext(Of L))
 
         ' Polls every 4 seconds, with no time limit, until the shared count drops to 8 or fewer,
         ' so up to 9 syncs run at once. Every path after the increment must decrement, or later
@@ -117,8 +117,9 @@ Public Class TortenixBaseProxy
         ' loop are caught, so the final decrement is reached.
         CurrentSyncConnections += 1
         Dim Reply As New Models.ServerLKModelListReplyContext(Of L)
-        If Not Await CheckConnection() Then
-            Reply.SetNoConnection(ObjectName + "/" + "Get" + ObjectName)
+        Dim Connection = Await CheckConnectionAsync()
+        If Not Connection.Success Then
+            Reply.SetNoConnection(ObjectName + "/" + "Get" + ObjectName, Connection)
             CurrentSyncConnections -= 1
             Return Reply
         End If
@@ -174,7 +175,7 @@ Public Class TortenixBaseProxy
                                 Reply.Success = False
                                 Dim WSJson As String = Await Response.Content.ReadAsStringAsync.ConfigureAwait(False)
                                 If WSJson Is Nothing OrElse WSJson = "" Then
-                                    Reply.ErrorContext = New Core.ErrorContext("Http Error " & Response.StatusCode & " - " & Response.StatusCode.ToString, "", "")
+                                    Reply.ErrorContext = New Xperios.Core.ErrorContext("Http Error " & Response.StatusCode & " - " & Response.StatusCode.ToString, "", "")
                                     Reply.ErrorContext.AdditionalInformation = Response.RequestMessage.ToString
                                     Reply.ErrorContext.MethodName = URL
                                 Else
@@ -183,7 +184,7 @@ Public Class TortenixBaseProxy
                                     ' throw, which lands in the Catch and becomes a fatal error
                                     ' instead.
                                     Dim errObj As Object = JsonConvert.DeserializeObject(WSJson)
-                                    Reply.ErrorContext = New Core.ErrorContext(JsonConvert.SerializeObject(errObj, Formatting.Indented), "", "")
+                                    Reply.ErrorContext = New Xperios.Core.ErrorContext(JsonConvert.SerializeObject(errObj, Formatting.Indented), "", "")
                                     Reply.ErrorContext.MethodName = URL
                                 End If
                                 Exit For
@@ -208,10 +209,11 @@ Public Class TortenixBaseProxy
     ''' Unlike GetToSyncAsync, this neither waits for nor counts toward CurrentSyncConnections, and
     ''' it reads the whole body into a string before deserialising.
     ''' </summary>
-    Protected Friend Async Function GetAPPToSyncAsync(Of L As Tortenix.Core.IBaseModel)(ObjectName As String, UseLastSyncDate As Boolean, LastSyncDateTime As Date, Offset As Integer, Take As Integer, ContactID As Guid, UseMasterDatabase As Boolean, CustomerID As Guid) As Task(Of Models.ServerLKModelListReplyContext(Of L))
+    Protected Friend Async Function GetAPPToSyncAsync(Of L As Tortenix.Xperios.Core.IBaseModel)(ObjectName As String, UseLastSyncDate As Boolean, LastSyncDateTime As Date, Offset As Integer, Take As Integer, ContactID As Guid, UseMasterDatabase As Boolean, CustomerID As Guid) As Task(Of Models.ServerLKModelListReplyContext(Of L))
         Dim Reply As New Models.ServerLKModelListReplyContext(Of L)
-        If Not Await CheckConnection() Then
-            Reply.SetNoConnection(ObjectName + "/" + "Get" + ObjectName)
+        Dim Connection = Await CheckConnectionAsync()
+        If Not Connection.Success Then
+            Reply.SetNoConnection(ObjectName + "/" + "Get" + ObjectName, Connection)
             Return Reply
         End If
         Dim URLAttributes As String
@@ -246,12 +248,12 @@ Public Class TortenixBaseProxy
                                 Reply.Success = False
                                 Dim WSJson As String = Await Response.Content.ReadAsStringAsync.ConfigureAwait(False)
                                 If WSJson Is Nothing OrElse WSJson = "" Then
-                                    Reply.ErrorContext = New Core.ErrorContext("Http Error " & Response.StatusCode & " - " & Response.StatusCode.ToString, "", "")
+                                    Reply.ErrorContext = New Xperios.Core.ErrorContext("Http Error " & Response.StatusCode & " - " & Response.StatusCode.ToString, "", "")
                                     Reply.ErrorContext.AdditionalInformation = Response.RequestMessage.ToString
                                     Reply.ErrorContext.MethodName = URL
                                 Else
                                     Dim errObj As Object = JsonConvert.DeserializeObject(WSJson)
-                                    Reply.ErrorContext = New Core.ErrorContext(JsonConvert.SerializeObject(errObj, Formatting.Indented), "", "")
+                                    Reply.ErrorContext = New Xperios.Core.ErrorContext(JsonConvert.SerializeObject(errObj, Formatting.Indented), "", "")
                                     Reply.ErrorContext.MethodName = URL
                                 End If
                                 Exit For
@@ -270,8 +272,9 @@ Public Class TortenixBaseProxy
     Protected Friend Async Function PostSQLCommandModelAsync(Api As String, Body As SQLCommandModel, UseMasterDatabase As Boolean) As Task(Of ServerObjectReplyContext(Of DataSet))
         ' Retries follow the same rule as GetToSyncAsync: only 403 repeats the post.
         Dim Reply As New ServerObjectReplyContext(Of DataSet)
-        If Not Await CheckConnection() Then
-            Reply.SetNoConnection(Api)
+        Dim Connection = Await CheckConnectionAsync()
+        If Not Connection.Success Then
+            Reply.SetNoConnection(Api, Connection)
             Return Reply
         End If
         For i As Integer = 0 To 5
@@ -289,19 +292,19 @@ Public Class TortenixBaseProxy
 
                         If Response.IsSuccessStatusCode Then
                             Dim WSJson As String = Await Response.Content.ReadAsStringAsync().ConfigureAwait(False)
-                            Reply = JsonConvert.DeserializeObject(Of Core.ServerObjectReplyContext(Of DataSet))(WSJson)
+                            Reply = JsonConvert.DeserializeObject(Of Xperios.Core.ServerObjectReplyContext(Of DataSet))(WSJson)
                             Exit For
                         Else
                             If Response.StatusCode <> HttpStatusCode.Forbidden Then
                                 Reply.Success = False
                                 Dim WSJson As String = Await Response.Content.ReadAsStringAsync.ConfigureAwait(False)
                                 If WSJson Is Nothing OrElse WSJson = "" Then
-                                    Reply.ErrorContext = New Core.ErrorContext("Http Error " & Response.StatusCode & " - " & Response.StatusCode.ToString, "", "")
+                                    Reply.ErrorContext = New Xperios.Core.ErrorContext("Http Error " & Response.StatusCode & " - " & Response.StatusCode.ToString, "", "")
                                     Reply.ErrorContext.AdditionalInformation = Response.RequestMessage.ToString
                                     Reply.ErrorContext.MethodName = URL
                                 Else
                                     Dim errObj As Object = JsonConvert.DeserializeObject(WSJson)
-                                    Reply.ErrorContext = New Core.ErrorContext(JsonConvert.SerializeObject(errObj, Formatting.Indented), "", "")
+                                    Reply.ErrorContext = New Xperios.Core.ErrorContext(JsonConvert.SerializeObject(errObj, Formatting.Indented), "", "")
                                     Reply.ErrorContext.MethodName = URL
                                 End If
                                 Exit For
@@ -318,5 +321,111 @@ Public Class TortenixBaseProxy
         Next
         Return Reply
     End Function
+
+#Region "Older BaseProxy calls"
+    ' V5 was written against an older BaseProxy: every call named its database (UseMaster), went
+    ' to an absolute URL from APIService through the one shared TortenixHttpClient, and its paths
+    ' end in Async. 024's BaseProxy takes the key and client from GetAPIKey()/GetHttpClient() and
+    ' refuses such paths, so the calls below keep the older form.
+    Protected Shared Property TortenixHttpClient As HttpClient
+    Protected Shared Property VersionNo As Integer
+
+    Protected Overrides Function GetAPIKey() As String
+        Return GetAPIKey(UseMasterDatabase)
+    End Function
+
+    ''' <summary>
+    ''' 024's own calls send paths relative to the service root, the part of APIService's URL
+    ''' before the controller.
+    ''' </summary>
+    Protected Overrides Function GetHttpClient() As Task(Of HttpClient)
+        If TortenixHttpClient.BaseAddress Is Nothing Then
+            Dim CheckURL As String = APIService("ConnectionManager/CheckConnection")
+            TortenixHttpClient.BaseAddress = New Uri(CheckURL.Substring(0, CheckURL.Length - "ConnectionManager/CheckConnection".Length))
+        End If
+        Return Task.FromResult(TortenixHttpClient)
+    End Function
+
+    Protected Friend Overloads Function GetAsync(Of T As IBaseModel)(ObjectName As String, query As String, UseMasterDatabase As Boolean) As Task(Of ServerModelReplyContext(Of T))
+        Return SendAsync(Of ServerModelReplyContext(Of T))(HttpMethod.Get, $"{ObjectName}/Get{ObjectName}Async", query, Nothing, UseMasterDatabase)
+    End Function
+    Protected Friend Overloads Function GetListAsync(Of T As IBaseModel)(Api As String, query As String, UseMasterDatabase As Boolean) As Task(Of ServerModelListReplyContext(Of T))
+        Return SendAsync(Of ServerModelListReplyContext(Of T))(HttpMethod.Get, Api, query, Nothing, UseMasterDatabase)
+    End Function
+    Protected Friend Overloads Function GetObjectAsync(Of T)(Api As String, query As String, UseMasterDatabase As Boolean) As Task(Of ServerObjectReplyContext(Of T))
+        Return SendAsync(Of ServerObjectReplyContext(Of T))(HttpMethod.Get, Api, query, Nothing, UseMasterDatabase)
+    End Function
+    Protected Friend Overloads Function GetObjectListAsync(Of T)(Api As String, query As String, UseMasterDatabase As Boolean) As Task(Of ServerObjectListReplyContext(Of T))
+        Return SendAsync(Of ServerObjectListReplyContext(Of T))(HttpMethod.Get, Api, query, Nothing, UseMasterDatabase)
+    End Function
+    Protected Friend Overloads Function UpdateAsync(Of T As IBaseModel)(ObjectName As String, Model As T, UseMasterDatabase As Boolean) As Task(Of ServerReplyContext)
+        Return SendAsync(Of ServerReplyContext)(HttpMethod.Post, $"{ObjectName}/Update{ObjectName}Async", "", Model, UseMasterDatabase)
+    End Function
+    Protected Friend Overloads Function UpdateListAsync(Of T As IBaseModel)(ObjectName As String, ModelList As List(Of T), UseMasterDatabase As Boolean) As Task(Of ServerReplyContext)
+        Return SendAsync(Of ServerReplyContext)(HttpMethod.Post, $"{ObjectName}/Update{ObjectName}ListAsync", "", ModelList, UseMasterDatabase)
+    End Function
+    Protected Friend Overloads Function PostAsync(Api As String, Query As String, UseMasterDatabase As Boolean) As Task(Of ServerReplyContext)
+        Return SendAsync(Of ServerReplyContext)(HttpMethod.Post, Api, Query, Nothing, UseMasterDatabase)
+    End Function
+    Protected Friend Overloads Function ExecuteAsync(Api As String, Query As String, UseMasterDatabase As Boolean) As Task(Of ServerReplyContext)
+        Return SendAsync(Of ServerReplyContext)(HttpMethod.Get, Api, Query, Nothing, UseMasterDatabase)
+    End Function
+    Protected Friend Overloads Function PostObjectAsync(Api As String, Query As String, Body As Object, UseMasterDatabase As Boolean) As Task(Of ServerReplyContext)
+        Return SendAsync(Of ServerReplyContext)(HttpMethod.Post, Api, Query, Body, UseMasterDatabase)
+    End Function
+    Protected Friend Overloads Function PostModelAsync(Of T As IBaseModel)(Api As String, Query As String, Body As T, UseMasterDatabase As Boolean) As Task(Of ServerReplyContext)
+        Return SendAsync(Of ServerReplyContext)(HttpMethod.Post, Api, Query, Body, UseMasterDatabase)
+    End Function
+    Protected Friend Overloads Function PostAndGetModelAsync(Of PostModelType As IBaseModel, GetModelType As IBaseModel)(Api As String, Query As String, Body As PostModelType, UseMasterDatabase As Boolean) As Task(Of ServerModelReplyContext(Of GetModelType))
+        Return SendAsync(Of ServerModelReplyContext(Of GetModelType))(HttpMethod.Post, Api, Query, Body, UseMasterDatabase)
+    End Function
+
+    ''' <summary>
+    ''' Retries as GetAPPToSyncAsync does: only a 403 repeats the request; the body, when there is
+    ''' one, goes as JSON.
+    ''' </summary>
+    Private Async Function SendAsync(Of R As {New, ServerReplyContext})(Method As HttpMethod, Api As String, Query As String, Body As Object, UseMasterDatabase As Boolean) As Task(Of R)
+        Dim Reply As New R
+        Dim Connection = Await CheckConnectionAsync().ConfigureAwait(False)
+        If Not Connection.Success Then
+            Reply.SetNoConnection(Api, Connection)
+            Return Reply
+        End If
+        For i As Integer = 0 To 5
+            Dim URL As String = APIService($"{Api}?{Query}")
+            Try
+                Using RequestMessage = New HttpRequestMessage(Method, URL)
+                    RequestMessage.Headers.Authorization = New AuthenticationHeaderValue("APIKey", GetAPIKey(UseMasterDatabase))
+                    If Body IsNot Nothing Then RequestMessage.Content = New StringContent(JsonConvert.SerializeObject(Body), Encoding.UTF8, "application/json")
+                    Using Response = Await TortenixHttpClient.SendAsync(RequestMessage).ConfigureAwait(False)
+                        If Response.IsSuccessStatusCode Then
+                            Dim WSJson As String = Await Response.Content.ReadAsStringAsync().ConfigureAwait(False)
+                            Reply = JsonConvert.DeserializeObject(Of R)(WSJson)
+                            Exit For
+                        ElseIf Response.StatusCode <> HttpStatusCode.Forbidden Then
+                            Reply.Success = False
+                            Dim WSJson As String = Await Response.Content.ReadAsStringAsync.ConfigureAwait(False)
+                            If WSJson Is Nothing OrElse WSJson = "" Then
+                                Reply.ErrorContext = New Xperios.Core.ErrorContext("Http Error " & Response.StatusCode & " - " & Response.StatusCode.ToString, "", "")
+                                Reply.ErrorContext.AdditionalInformation = Response.RequestMessage.ToString
+                                Reply.ErrorContext.MethodName = URL
+                            Else
+                                Dim errObj As Object = JsonConvert.DeserializeObject(WSJson)
+                                Reply.ErrorContext = New Xperios.Core.ErrorContext(JsonConvert.SerializeObject(errObj, Formatting.Indented), "", "")
+                                Reply.ErrorContext.MethodName = URL
+                            End If
+                            Exit For
+                        End If
+                    End Using
+                End Using
+            Catch ex As Exception
+                Reply = New R
+                Reply.SetFatalError(Api, ex, Api, URL)
+                Exit For
+            End Try
+        Next
+        Return Reply
+    End Function
+#End Region
 
 End Class

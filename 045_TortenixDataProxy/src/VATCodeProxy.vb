@@ -15,8 +15,8 @@ Public Class VATCodeProxy
         Me.APIKey = APIKey
     End Sub
 
-    Public Function ValidateLocalTable(Optional UseMasterDatabase As Boolean = False) As Core.ServerObjectReplyContext(Of Boolean)
-        Dim vReply As Core.ServerObjectReplyContext(Of Boolean) = New Core.ServerObjectReplyContext(Of Boolean) With {.ReplyObject = True}
+    Public Function ValidateLocalTable(Optional UseMasterDatabase As Boolean = False) As Xperios.Core.ServerObjectReplyContext(Of Boolean)
+        Dim vReply As Xperios.Core.ServerObjectReplyContext(Of Boolean) = New Xperios.Core.ServerObjectReplyContext(Of Boolean) With {.ReplyObject = True}
         Dim vTableName As String = "tblVATCode"
         If UseMasterDatabase = True Then
             vTableName = vTableName & "Master"
@@ -25,13 +25,13 @@ Public Class VATCodeProxy
             ' Proceed!
             Dim vTargetVersionNo As Integer = 2
             ' Get the current version from the database if it exists
-            Dim vObjectVersionReply As Core.ServerObjectReplyContext(Of Integer) = LocalDatabase.GetLocalObjectVersionNo(vTableName)
+            Dim vObjectVersionReply As Xperios.Core.ServerObjectReplyContext(Of Integer) = LocalDatabase.GetLocalObjectVersionNo(vTableName)
             If vObjectVersionReply.Success = False Then
                 vReply = vObjectVersionReply.AsServerObjectReplyContext(Of Boolean)(False)
                 Return vReply
             End If
 
-            Dim vObjectExistsReply As Core.ServerObjectReplyContext(Of Boolean) = LocalDatabase.TableExists(vTableName)
+            Dim vObjectExistsReply As Xperios.Core.ServerObjectReplyContext(Of Boolean) = LocalDatabase.TableExists(vTableName)
             If vObjectExistsReply.Success = False Then
                 Return vObjectExistsReply
             End If
@@ -129,7 +129,7 @@ Public Class VATCodeProxy
 
 
     Public Async Function UpdateVATCodeListToSyncAsync(RecordInSync As Boolean, syncVATCodeModels As List(Of syncVATCodeModel), Optional UseMasterDatabase As Boolean = False) As Task(Of ServerReplyContext)
-        Dim vValidateReply As Core.ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
+        Dim vValidateReply As Xperios.Core.ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
         If vValidateReply.Success = False Then
             Return vValidateReply.ToServerReplyContext()
         End If
@@ -237,7 +237,7 @@ Public Class VATCodeProxy
 
     Public Async Function DeleteVATCodeToSyncAsync(RecordInSync As Boolean, VATCode As Guid, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerReplyContext)
         ' Check if the local table exists
-        Dim vValidateReply As Core.ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
+        Dim vValidateReply As Xperios.Core.ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
         If vValidateReply.Success = False Then
             Return vValidateReply.ToServerReplyContext
         End If
@@ -284,7 +284,7 @@ Public Class VATCodeProxy
 
     Public Async Function DeleteVATCodeListToSyncAsync(RecordInSync As Boolean, syncVATCodeGuids As List(Of Guid), Optional UseMasterDatabase As Boolean = False) As Task(Of ServerReplyContext)
         ' Check if the local table exists
-        Dim vValidateReply As Core.ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
+        Dim vValidateReply As Xperios.Core.ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
         If vValidateReply.Success = False Then
             Return vValidateReply.ToServerReplyContext
         End If

@@ -91,22 +91,22 @@ Public Class VisionPeriodProxy
 
 #Region "Proxy Functions"
 
-    Public Async Function GetVisionPeriodListAsync(IncludeArchive As Boolean, Offset As Integer, Take As Integer, Optional ByVal UseMaster As Boolean = False) As Task(Of Tortenix.Core.ServerModelListReplyContext(Of VisionPeriodModel))
+    Public Async Function GetVisionPeriodListAsync(IncludeArchive As Boolean, Offset As Integer, Take As Integer, Optional ByVal UseMaster As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of VisionPeriodModel))
         Dim cmd As String = ""
         cmd = String.Format("IncludeArchive={0}&Offset={1}&Take={2}", IncludeArchive, Offset, Take)
         Return Await Me.GetListAsync(Of VisionPeriodModel)("VisionPeriod/GetVisionPeriodListAsync", cmd, UseMaster).ConfigureAwait(False)
     End Function
 
-    Public Async Function GetVisionPeriodAsync(VisionPeriod As Guid, Optional ByVal UseMaster As Boolean = False) As Task(Of Tortenix.Core.ServerModelReplyContext(Of VisionPeriodModel))
+    Public Async Function GetVisionPeriodAsync(VisionPeriod As Guid, Optional ByVal UseMaster As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerModelReplyContext(Of VisionPeriodModel))
         Dim cmd As String = ""
         cmd = String.Format("VisionPeriod={0}", VisionPeriod)
         Return Await Me.GetAsync(Of VisionPeriodModel)("VisionPeriod", cmd, UseMaster).ConfigureAwait(False)
     End Function
 
-    Public Async Function UpdateVisionPeriodAsync(VisionPeriodModel As VisionPeriodModel, Optional ByVal UseMaster As Boolean = False) As Task(Of Tortenix.Core.ServerReplyContext)
+    Public Async Function UpdateVisionPeriodAsync(VisionPeriodModel As VisionPeriodModel, Optional ByVal UseMaster As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Dim result = Await Me.UpdateAsync(Of VisionPeriodModel)("VisionPeriod", VisionPeriodModel, UseMaster).ConfigureAwait(False)
         If result.Success Then
-            CType(VisionPeriodModel, Tortenix.Core.BaseModel).AcceptAllChanges()
+            CType(VisionPeriodModel, Tortenix.Xperios.Core.BaseModel).AcceptAllChanges()
         End If
         Return result
     End Function
@@ -116,7 +116,7 @@ Public Class VisionPeriodProxy
 #Region "Synchronization Functions"
 
     Public Async Function GetVisionPeriodToSyncAsync(LastSyncDateTime As Date, Offset As Integer, Take As Integer, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of Tortenix.Models.ServerLKModelListReplyContext(Of Tortenix.Models.syncVisionPeriodModel))
-        Dim rc As Tortenix.Core.ServerObjectReplyContext(Of Boolean)
+        Dim rc As Tortenix.Xperios.Core.ServerObjectReplyContext(Of Boolean)
         rc = Me.ValidateLocalTable(UseMasterDatabase)
         If rc.Success Then
             Dim RetVal = Await Me.GetToSyncAsync(Of Tortenix.Models.syncVisionPeriodModel)("VisionPeriod", rc.ReplyObject, LastSyncDateTime, Offset, Take, UseMasterDatabase).ConfigureAwait(False)
@@ -128,11 +128,11 @@ Public Class VisionPeriodProxy
         End If
     End Function
 
-    Public Async Function UpdateVisionPeriodToSyncAsync(RecordInSync As Boolean, syncVisionPeriodModel As Tortenix.Models.syncVisionPeriodModel, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of Tortenix.Core.ServerReplyContext)
+    Public Async Function UpdateVisionPeriodToSyncAsync(RecordInSync As Boolean, syncVisionPeriodModel As Tortenix.Models.syncVisionPeriodModel, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Return Await Me.UpdateVisionPeriodListToSyncAsync(RecordInSync, New Generic.List(Of syncVisionPeriodModel) From {syncVisionPeriodModel}, UseMasterDatabase)
     End Function
 
-    Public Async Function UpdateVisionPeriodListToSyncAsync(RecordInSync As Boolean, syncVisionPeriodModels As Generic.List(Of Tortenix.Models.syncVisionPeriodModel), Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of Tortenix.Core.ServerReplyContext)
+    Public Async Function UpdateVisionPeriodListToSyncAsync(RecordInSync As Boolean, syncVisionPeriodModels As Generic.List(Of Tortenix.Models.syncVisionPeriodModel), Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Dim rc = Me.ValidateLocalTable(UseMasterDatabase)
         If rc.Success Then
             Dim TableName = "tblVisionPeriod"
@@ -227,7 +227,7 @@ Public Class VisionPeriodProxy
         End If
     End Function
 
-    Public Async Function DeleteVisionPeriodToSyncAsync(RecordInSync As Boolean, VisionPeriod As Guid, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of Tortenix.Core.ServerReplyContext)
+    Public Async Function DeleteVisionPeriodToSyncAsync(RecordInSync As Boolean, VisionPeriod As Guid, Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Dim rc = Me.ValidateLocalTable(UseMasterDatabase)
         If rc.Success Then
             Dim TableName = "tblVisionPeriod"
@@ -266,7 +266,7 @@ Public Class VisionPeriodProxy
         End If
     End Function
 
-    Public Async Function DeleteVisionPeriodListToSyncAsync(RecordInSync As Boolean, syncVisionPeriodGuids As Generic.List(Of Guid), Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of Tortenix.Core.ServerReplyContext)
+    Public Async Function DeleteVisionPeriodListToSyncAsync(RecordInSync As Boolean, syncVisionPeriodGuids As Generic.List(Of Guid), Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Dim rc = Me.ValidateLocalTable(UseMasterDatabase)
         If rc.Success Then
             Dim TableName = "tblVisionPeriod"
