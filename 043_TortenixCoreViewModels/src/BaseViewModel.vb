@@ -1,6 +1,6 @@
 Imports System.ComponentModel
 <Bindable(True)>
-Public Class BaseViewModel
+Partial Public Class BaseViewModel
     Implements INotifyPropertyChanged
     Implements IBaseViewModel
     Public Property ToolBarRefeshed As Boolean

@@ -2,7 +2,7 @@
 ''' Holds the settings of one chart series. Each setter raises its notification only when
 ''' ChangePropertyValue reports a change, so assigning the current value again raises nothing.
 ''' </summary>
-Public Class SeriesViewModel
+Partial Public Class SeriesViewModel
     Inherits BaseViewModel
 
     Private m_Type As TortenixCoreEnums.SeriesType
@@ -71,7 +71,7 @@ End Class
 ''' Axis counterpart of SeriesViewModel. It follows the same change-only notification rule but
 ''' has no Type or Title.
 ''' </summary>
-Public Class AxisViewModel
+Partial Public Class AxisViewModel
     Inherits BaseViewModel
 
     Private m_Source As IEnumerable

@@ -34,11 +34,11 @@ Public Class CommonViewModel
 			If ItemModelBase Is Nothing Then
 				If ItemModelBase IsNot Nothing Then
 					Select Case ItemModelBase.ObjectState
-						Case DataObjects.DataEnums.ObjectStateEnum.Added
+						Case DataEnums.ObjectStateEnum.Added
 							ObjectStateDsc = "Added"
-						Case DataObjects.DataEnums.ObjectStateEnum.Modified
+						Case DataEnums.ObjectStateEnum.Modified
 							ObjectStateDsc = "Modified"
-						Case DataObjects.DataEnums.ObjectStateEnum.Unchanged
+						Case DataEnums.ObjectStateEnum.Unchanged
 							ObjectStateDsc = "Unchanged"
 					End Select
 				End If
@@ -46,11 +46,11 @@ Public Class CommonViewModel
 				' ObjectStateDsc follows the model's state. Any other state leaves the
 				' previous description in place.
 				Select Case ItemModelBase.ObjectState
-					Case DataObjects.DataEnums.ObjectStateEnum.Added
+					Case DataEnums.ObjectStateEnum.Added
 						ObjectStateDsc = "Added"
-					Case DataObjects.DataEnums.ObjectStateEnum.Modified
+					Case DataEnums.ObjectStateEnum.Modified
 						ObjectStateDsc = "Modified"
-					Case DataObjects.DataEnums.ObjectStateEnum.Unchanged
+					Case DataEnums.ObjectStateEnum.Unchanged
 						ObjectStateDsc = "Unchanged"
 				End Select
 			End If
@@ -88,28 +88,28 @@ Public Class CommonViewModel
 	''' <summary>
 	''' If we are based on an underlying data model set it here
 	''' </summary>
-	Public Property ItemModelBase() As DataObjects.Interfaces.IBaseModel Implements ICommonViewModel.ItemModelBase
+	Public Property ItemModelBase() As IBaseModel Implements ICommonViewModel.ItemModelBase
 		Get
 			Return m_ItemModelBase
 		End Get
-		Set(ByVal value As DataObjects.Interfaces.IBaseModel)
-			If MyBase.ChangePropertyValue(Of DataObjects.Interfaces.IBaseModel)(m_ItemModelBase, value) Then
+		Set(ByVal value As IBaseModel)
+			If MyBase.ChangePropertyValue(Of IBaseModel)(m_ItemModelBase, value) Then
 				RaisePropertyChanged("ItemModelBase")
 			End If
 		End Set
 	End Property
-	Private m_ItemModelBase As DataObjects.Interfaces.IBaseModel
+	Private m_ItemModelBase As IBaseModel
 
 	''' <summary>
 	''' This defined if we are a data based 
 	''' </summary>
-	Public Property ObjectState() As DataObjects.DataEnums.ObjectStateEnum Implements ICommonViewModel.ObjectState
+	Public Property ObjectState() As DataEnums.ObjectStateEnum Implements ICommonViewModel.ObjectState
 		Get
 			' With no underlying model the object reports Unchanged.
 			If ItemModelBase IsNot Nothing Then Return ItemModelBase.ObjectState
-			Return DataObjects.DataEnums.ObjectStateEnum.Unchanged
+			Return DataEnums.ObjectStateEnum.Unchanged
 		End Get
-		Set(ByVal value As DataObjects.DataEnums.ObjectStateEnum)
+		Set(ByVal value As DataEnums.ObjectStateEnum)
 			' Requires ItemModelBase to be set, because it is used without a null check.
 			ItemModelBase.ObjectState = value
 		End Set

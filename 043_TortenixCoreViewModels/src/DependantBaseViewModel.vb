@@ -1,7 +1,7 @@
 ''' <summary>
 ''' A type of list view model item that requires a containing view model to save changes - rollup is the same as Baseviewmodel
 ''' </summary>
-Public MustInherit Class DependantBaseViewModel(Of T As DataObjects.Interfaces.IBaseModel)
+Public MustInherit Class DependantBaseViewModel(Of T As IBaseModel)
     Inherits BaseViewModel
 
     Implements IDependantBaseViewModel(Of T)
@@ -17,12 +17,12 @@ Public MustInherit Class DependantBaseViewModel(Of T As DataObjects.Interfaces.I
     ''' <summary>
     ''' With no model the item reports Unchanged. The setter needs ItemModel to be set.
     ''' </summary>
-    Public Property ObjectState() As DataObjects.DataEnums.ObjectStateEnum
+    Public Property ObjectState() As DataEnums.ObjectStateEnum Implements IDependantBaseViewModel(Of T).ObjectState
         Get
-            If ItemModel Is Nothing Then Return DataObjects.DataEnums.ObjectStateEnum.Unchanged
+            If ItemModel Is Nothing Then Return DataEnums.ObjectStateEnum.Unchanged
             Return ItemModel.ObjectState
         End Get
-        Set(ByVal value As DataObjects.DataEnums.ObjectStateEnum)
+        Set(ByVal value As DataEnums.ObjectStateEnum)
             ItemModel.ObjectState = value
         End Set
     End Property
@@ -33,7 +33,7 @@ Public MustInherit Class DependantBaseViewModel(Of T As DataObjects.Interfaces.I
     ''' Should this item be shown in the list? The underlying list container gets this value from the item and always
     ''' wants to show all if one is modified.
     ''' </summary>
-    Public Overridable ReadOnly Property ShowItem() As Boolean
+    Public Overridable ReadOnly Property ShowItem() As Boolean Implements IDependantBaseViewModel(Of T).ShowItem
         Get
             ' Deleted items are hidden from the list. ItemModel must be set, because it is
             ' read without a null check.
@@ -46,7 +46,7 @@ Public MustInherit Class DependantBaseViewModel(Of T As DataObjects.Interfaces.I
     ''' Lets outside code, such as a container, raise a change notification for any property on
     ''' this item.
     ''' </summary>
-    Public Sub ItemModified(ByVal PropertyName As String)
+    Public Sub ItemModified(ByVal PropertyName As String) Implements IDependantBaseViewModel(Of T).ItemModified
         RaisePropertyChanged(PropertyName)
     End Sub
 
@@ -71,7 +71,7 @@ Public MustInherit Class DependantBaseViewModel(Of T As DataObjects.Interfaces.I
     ''' <summary>
     ''' Set default values - called prior to the user seeing the UI for the object
     ''' </summary>
-    Public Overridable Sub SetDefaults()
+    Public Overridable Sub SetDefaults() Implements IDependantBaseViewModel(Of T).SetDefaults
     End Sub
 
     ''' <summary>

@@ -51,7 +51,7 @@ Public MustInherit Class DialogBaseViewModel
 	''' <summary>
 	''' ToolTip for popup
 	''' </summary>
-	Public ReadOnly Property Help_ToolTip As String Implements IHelpPopup.Help_ToolTip
+	Public ReadOnly Property Help_ToolTip As String
 		Get
 			Return "Click for help"
 		End Get
@@ -226,14 +226,15 @@ Public MustInherit Class DialogBaseViewModel
 	''' <summary>
 	''' Unfortunately a no worker, just adds placeholder for derrived classes
 	''' </summary>
-	Public Overridable Overloads Sub DefineMenuToolBar()
+	Public Overrides Function DefineMenuToolBar() As List(Of ToolBarItem)
 		' Clearing first means that calling this again does not duplicate buttons. The keys
 		' must match those in ShowToolBarTool and MenuBarButtonCommandExecute.
 		ToolBarItems.Clear()
 		'Add default exit item
            ToolBarItems.Add(New ToolBarItem With {.ToolBarItemKey = "ExitWindow", .ToolBarToolTip = "Exit Window", .ToolBarItemVisibleAction = Function() ShowToolBarTool("ExitWindow")})
            ToolBarItems.Add(New ToolBarItem With {.ToolBarItemKey = "SaveAndCloseRecord", .ToolBarToolTip = "Save Changes and Exit", .ToolBarItemVisibleAction = Function() ShowToolBarTool("SaveAndCloseRecord")})
-       End Sub
+		Return ToolBarItems
+       End Function
 	''' <summary>
 	''' Exit is always shown so the user has a way out. Save-and-close is shown only when there
 	''' are changes. Unknown keys are shown.
@@ -256,11 +257,11 @@ Public MustInherit Class DialogBaseViewModel
 	''' <summary>
 	''' Override to implement help in the viewmodel
 	''' </summary>
-	Public Overridable Function GetHelpText(ByVal ControlName As String) As String
+	Public Overridable Function GetHelpText(ByVal ControlName As String) As String Implements IHelpPopup.GetHelpText
 		Return ""
 	End Function
 
-	Public Property HelpPopupEnabled As Boolean
+	Public Property HelpPopupEnabled As Boolean Implements IHelpPopup.HelpPopupEnabled
 		Get
 			Return m_HelpPopupEnabled
 		End Get

@@ -10,11 +10,11 @@
 ''' remove the alert dialog model view from the main window model view
 ''' This will automatically remove the view
 ''' </remarks>
-Public Class DisplayPanelViewModel
+Partial Public Class DisplayPanelViewModel
     Inherits BaseViewModel
 
     Private m_View As Object
-    Public Property View As Object
+    Public Property View As Object Implements IDisplayPanelViewModel.View
         Get
             Return m_View
         End Get
@@ -25,30 +25,16 @@ Public Class DisplayPanelViewModel
         End Set
     End Property
 
-    Private m_ViewModel As Object
-    Public Property ViewModel As Object
-        Get
-            Return m_ViewModel
-        End Get
-        Set(value As Object)
-            If ChangePropertyValue(Me.m_ViewModel, value) Then
-                RaisePropertyChanged("ViewModel")
-            End If
-        End Set
-    End Property
+    Private m_ViewModel As IUpdateableViewModel
 
-    ''' <summary>
-    ''' An empty key means the panel runs without a session.
-    ''' </summary>
-    Public MenuItemKey As String
-    Public Property Session As ISession
+    Public Property Session As ISession Implements IDisplayPanelViewModel.Session
 
     Public Sub StartSession(MenuItemKey As String)
         ' With no SessionManager nothing starts and any existing Session is kept.
         If Bootstrapper.SessionManager IsNot Nothing Then Session = Bootstrapper.SessionManager.StartSession(MenuItemKey)
     End Sub
 
-    Public Sub EndSession()
+    Public Sub EndSession() Implements IDisplayPanelViewModel.EndSession
         ' Clearing Session makes a repeated call do nothing, so Reset, RemovePanel and
         ' EndAllSessions never end one session twice.
         If Session IsNot Nothing Then

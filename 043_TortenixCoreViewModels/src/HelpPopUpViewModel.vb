@@ -1,6 +1,6 @@
 Imports System.Timers
 
-Public Class HelpPopupViewModel
+Partial Public Class HelpPopupViewModel
     Inherits BaseViewModel
 
     Enum DisplayLocationEnum

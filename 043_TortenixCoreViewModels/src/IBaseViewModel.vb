@@ -2,7 +2,7 @@
 ''' Members shared by every view model: change notification, identity, message bubbling,
 ''' initialisation and reads by property name.
 ''' </summary>
-Public Interface IBaseViewModel
+Partial Public Interface IBaseViewModel
   ''' <summary>
   ''' Generic implementation of INotifyPropertyChanged. Allows property chnages to be raised on the View and for 
   ''' changes in the ViewModel/Model

@@ -4,7 +4,7 @@ Imports System.Threading.Tasks
 ''' Contract for a screen container that holds display panels, its menu item, an identity and a
 ''' lookup collection.
 ''' </summary>
-Public Interface IContainerViewModel
+Partial Public Interface IContainerViewModel
 #Region "Conainer ViewModel"
 Property DisplayPanelCollectionViewModel As DisplayPanelCollectionViewModel
 

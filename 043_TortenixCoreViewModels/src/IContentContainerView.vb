@@ -1,7 +1,7 @@
 ''' <summary>
 ''' View side of a content container. It receives task panel content and can be cleared.
 ''' </summary>
-Public Interface IContentContainerView
+Partial Public Interface IContentContainerView
 
   'Implemented In TileWithTasks only at the moment.
   'Developers should add a task panel to the Tiles in the view that has a g_ControlName of "TaskPanel" This will display on the View event.

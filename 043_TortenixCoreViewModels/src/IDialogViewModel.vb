@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Adds both drag and drop contracts to IUpdateableViewModel for dialog view models.
 ''' </summary>
-Public Interface IDialogViewModel
+Partial Public Interface IDialogViewModel
   Inherits IDragAndDropCollectionViewModel
   Inherits IDragAndDropViewModel
   Inherits IUpdateableViewModel

@@ -1,7 +1,7 @@
 ''' <summary>
 ''' These are DialogWindowViewmModels . They repeat messy code for Dragging, canOK, Canable, Modified.
 ''' </summary>
-Public Interface IDialogWindowBaseViewModel
+Partial Public Interface IDialogWindowBaseViewModel
   Inherits IDragAndDropCollectionViewModel
   Inherits IDragAndDropViewModel
   ReadOnly Property MenuBarButtonCommand As Object

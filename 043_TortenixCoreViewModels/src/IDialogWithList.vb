@@ -2,7 +2,7 @@
 ''' Builds on IUpdateableBaseViewModel, not IUpdateableViewModel, so the toolbar and state members
 ''' are not part of this contract.
 ''' </summary>
-Public Interface IDialogWithList
+Partial Public Interface IDialogWithList
   Inherits IUpdateableBaseViewModel
   Function InitialiseList(ByVal Param As String) As ILKBaseViewModelCollection
 

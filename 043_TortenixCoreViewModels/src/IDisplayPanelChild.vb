@@ -1,4 +1,4 @@
-Public Interface IDisplayPanelChild
+Partial Public Interface IDisplayPanelChild
   ''' <summary>
   ''' Receives the view model as Object, to use as its data context.
   ''' </summary>

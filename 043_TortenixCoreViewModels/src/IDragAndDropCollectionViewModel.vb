@@ -1,4 +1,4 @@
-Public Interface IDragAndDropCollectionViewModel
+Partial Public Interface IDragAndDropCollectionViewModel
   ''' <summary>
   ''' Command which will run - probably code will be manual in class unless it is bulk tyopes e.g. IListItembaseViewModel or DialogwindowBaseViewModel with standard ITemdroppedCode
   ''' </summary>

@@ -1,7 +1,7 @@
 ''' <summary>
 ''' This will be coded uniquely for each ItemDropped action
 ''' </summary>
-Public Interface IDragAndDropViewModel
+Partial Public Interface IDragAndDropViewModel
   ''' <summary>
   ''' This will be used as a message after the drop is complete.
   ''' </summary>

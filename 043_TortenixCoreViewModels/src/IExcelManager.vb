@@ -1,6 +1,6 @@
 Imports System.Threading.Tasks
 
-Public Interface IExcelManager
+Partial Public Interface IExcelManager
 
   ''' <summary>
   ''' Builds the workbook from a SQL query string and reports the outcome through

@@ -1,4 +1,4 @@
-Public Interface IExcelViewModel
+Partial Public Interface IExcelViewModel
 
   Property CurrentExportRecord As Integer
   Property DataGridUID As String

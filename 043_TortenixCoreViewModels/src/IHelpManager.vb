@@ -2,7 +2,7 @@
 ''' Controls are passed as Object, so this interface references no UI framework types. Every show
 ''' and hide call names the parent control.
 ''' </summary>
-Public Interface IHelpManager
+Partial Public Interface IHelpManager
 
   ''' <summary>
   '''  Shows or hides the HelpPopup. This is processed by the Foreground control setting IHelpPopup.HelpPopupEnabled.

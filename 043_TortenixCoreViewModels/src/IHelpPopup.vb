@@ -1,4 +1,4 @@
-Public Interface IHelpPopup
+Partial Public Interface IHelpPopup
 
   ''' <summary>
   ''' This will return the HelpText for the selected ControlName 

@@ -1,4 +1,4 @@
-Public Interface IIconProvider
+Partial Public Interface IIconProvider
   ''' <summary>
   ''' Returns a custom icon to replace the default icon when it is called in the view ( typically used for buttons in toolbars.
   ''' By this choice the Icon is not stored in the database as a SVG image.

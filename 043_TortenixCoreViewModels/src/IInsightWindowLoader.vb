@@ -1,4 +1,4 @@
-Public Interface IInsightWindowLoader
+Partial Public Interface IInsightWindowLoader
   Sub CloseDialogWindow()
   Sub DisplayInsightWindow(ByVal InsightViewModel As Object)
   ''' <summary>

@@ -1,4 +1,4 @@
-Public Interface ILKBaseViewModel
+Partial Public Interface ILKBaseViewModel
   Inherits IBaseViewModel
 
   ReadOnly Property ID As Guid

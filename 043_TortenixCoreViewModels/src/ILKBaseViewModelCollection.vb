@@ -1,6 +1,6 @@
 Imports System.Threading.Tasks
 
-Public Interface ILKBaseViewModelCollection
+Partial Public Interface ILKBaseViewModelCollection
   Inherits IBaseViewModel
 
   ''' <summary>

@@ -1,4 +1,4 @@
-Public Interface IListBaseViewCollection
+Partial Public Interface IListBaseViewCollection
   Inherits IUpdateableViewModel
 
 

@@ -1,4 +1,4 @@
-Public Interface IListItemBaseViewModel
+Partial Public Interface IListItemBaseViewModel
   Inherits IUpdateableViewModel
 
   ReadOnly Property ItemTypeTitle As String

@@ -1,6 +1,6 @@
 Imports System.Threading.Tasks
 
-Public Interface IListModifyItemBaseViewModel
+Partial Public Interface IListModifyItemBaseViewModel
   Inherits IListItemBaseViewModel
 
 

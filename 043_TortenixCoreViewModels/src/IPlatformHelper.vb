@@ -1,11 +1,11 @@
 Imports System.Threading.Tasks
-Imports Tortenix.Core.TortenixCoreEnums
+Imports Tortenix.Core.ViewModels.TortenixCoreEnums
 Imports Microsoft.VisualBasic
 
 ''' <summary>
 ''' Platform services for folders, images, messages, questions, clipboard and network checks.
 ''' </summary>
-Public Interface IPlatformHelper
+Partial Public Interface IPlatformHelper
   Function GetLastDeviceInput() As DateTime
   Sub LoadConfig(ProductName As String)
   Sub DisplayConfigWindow()

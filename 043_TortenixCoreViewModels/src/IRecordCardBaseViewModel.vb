@@ -4,7 +4,7 @@ Imports System.Threading.Tasks
 ''' Contract for a record card screen. It also carries every member of IUpdateableViewModel and of
 ''' that interface's own bases.
 ''' </summary>
-Public Interface IRecordCardBaseViewModel
+Partial Public Interface IRecordCardBaseViewModel
   Inherits IUpdateableViewModel
   Property MenuItem As MenuItem
   ReadOnly Property MenuBarButtonCommand As Object

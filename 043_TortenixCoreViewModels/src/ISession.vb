@@ -3,14 +3,13 @@ Imports Tortenix.Core.DataEnums
 ''' <summary>
 ''' A session records a menu key together with its start and end times.
 ''' </summary>
-Public Interface ISession
+Partial Public Interface ISession
 
 
   Property SessionID As Guid
   Property MenuItemKey As String
   Property StartDateTime As Date
   Property EndDateTime As Date
-  Property ObjectState As ObjectStateEnum
 
   Sub Save()
 

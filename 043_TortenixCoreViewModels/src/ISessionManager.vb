@@ -1,7 +1,7 @@
 Imports System.Collections.Generic
 Imports Tortenix.Core.DataEnums
 
-Public Interface ISessionManager
+Partial Public Interface ISessionManager
 
   Property Sessions As List(Of ISession)
   ''' <summary>

@@ -1,6 +1,6 @@
 Imports System.Collections.Generic
 
-Public Interface ISpreadsheetViewModel
+Partial Public Interface ISpreadsheetViewModel
   Inherits IBaseViewModel
 
   Property SpreadsheetFileName As String

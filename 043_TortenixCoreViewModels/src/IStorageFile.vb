@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Content is a whole Byte array, so the file is held in memory.
 ''' </summary>
-Public Interface IStorageFile
+Partial Public Interface IStorageFile
 
   Property FileType As String
   Property ContentType As String

@@ -1,4 +1,4 @@
-Public Interface IStyleManager
+Partial Public Interface IStyleManager
 
   ''' <summary>
   ''' Called with no argument, the theme name is "Dark".

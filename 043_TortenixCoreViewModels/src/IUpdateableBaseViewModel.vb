@@ -1,7 +1,7 @@
 Imports System.Collections.Generic
 Imports System.Threading.Tasks
 
-Public Interface IUpdateableBaseViewModel
+Partial Public Interface IUpdateableBaseViewModel
   Inherits IBaseViewModel
 
   Function DefineMenuToolBar() As List(Of ToolBarItem)

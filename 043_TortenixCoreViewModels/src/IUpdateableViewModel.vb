@@ -1,16 +1,15 @@
 Imports System.Collections.Generic
 Imports Tortenix.Core.DataEnums
-Imports Tortenix.Core.TortenixCoreEnums
+Imports Tortenix.Core.ViewModels.TortenixCoreEnums
 
 ''' <summary>
 ''' Adds object state, toolbar and busy-progress members to IUpdateableBaseViewModel.
 ''' </summary>
-Public Interface IUpdateableViewModel
+Partial Public Interface IUpdateableViewModel
   Inherits IUpdateableBaseViewModel
 
   Property UseMaster As Boolean
   Property IsAnonymous As Boolean
-  Property ObjectState As ObjectStateEnum
   Property ItemModelBase As IBaseModel
   Property IsPopout As Boolean
   ''' <summary>

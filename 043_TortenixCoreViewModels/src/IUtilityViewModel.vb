@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Utility screens expose only their menu item through this contract.
 ''' </summary>
-Public Interface IUtilityViewModel
+Partial Public Interface IUtilityViewModel
   Property MenuItem As MenuItem
 End Interface

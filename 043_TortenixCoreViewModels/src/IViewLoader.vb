@@ -2,7 +2,7 @@
 ''' Resolves views by menu key or by view name. Every view comes back as Object, so callers must
 ''' cast it.
 ''' </summary>
-Public Interface IViewLoader
+Partial Public Interface IViewLoader
 
   ''' <summary>
   ''' The seven GetMenuItem lookups each take only a menu key and differ by the kind of view they

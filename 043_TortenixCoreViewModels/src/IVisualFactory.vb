@@ -1,4 +1,4 @@
-Public Interface IVisualFactory
+Partial Public Interface IVisualFactory
 
   ''' <summary>
   ''' Fontsize is a Short, so sizes above 32767 cannot be passed.

@@ -4,7 +4,7 @@ Imports Tortenix.Core.Serialisation
 ''' Base for list item view models that wrap a row model. ObjectState and ShowItem read through
 ''' LKBaseModel.
 ''' </summary>
-Public MustInherit Class LKBaseViewModel
+Partial Public MustInherit Class LKBaseViewModel
     Inherits BaseViewModel
     Implements ILKBaseViewModel
 
@@ -29,7 +29,7 @@ Public MustInherit Class LKBaseViewModel
     End Enum
 #Region "IViewModelProperties Implementation"
     Public MustOverride ReadOnly Property ID As Guid Implements ILKBaseViewModel.ID
-    Public Property LKBaseModel As Serialisation.ILKRowBaseModel
+    Public Property LKBaseModel As ILKRowBaseModel
     Public Property ModifyProperties As Boolean Implements ILKBaseViewModel.ModifyProperties
 
     Public Overridable Function GetAbbrv() As String

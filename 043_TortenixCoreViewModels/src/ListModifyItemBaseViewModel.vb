@@ -1,5 +1,5 @@
 ''' <summary>Base ViewModel for List Modify Item ViewModel.</summary>
-Public MustInherit Class ListModifyItemBaseViewModel
+Partial Public MustInherit Class ListModifyItemBaseViewModel
     Inherits ListItemBaseViewModel
     Implements IListModifyItemBaseViewModel
 

@@ -2,7 +2,7 @@
 ''' Defines one toolbar entry. Visibility and tooltip can be recomputed from delegates through
 ''' SetVisibility and SetTooltip.
 ''' </summary>
-Public Class ToolBarItem
+Partial Public Class ToolBarItem
     Inherits BaseViewModel
 
 #Region "New ToolBar Definition Classes"

@@ -2,7 +2,7 @@
 ''' Base for editable screens. Derived classes supply the toolbar, command handling, loading and
 ''' the unsaved-change check. Saving and the exit and save checks default to no-ops.
 ''' </summary>
-Public MustInherit Class UpdateableBaseViewModel
+Partial Public MustInherit Class UpdateableBaseViewModel
     Inherits BaseViewModel
     Implements IUpdateableBaseViewModel
 
@@ -23,6 +23,7 @@ Public MustInherit Class UpdateableBaseViewModel
     Public MustOverride Function UpdateRequiredAsync() As Task(Of Boolean) Implements IUpdateableBaseViewModel.UpdateRequiredAsync
     Public MustOverride Sub ViewModeChanged() Implements IUpdateableBaseViewModel.ViewModeChanged
     Public MustOverride Property ViewMode As TortenixCoreEnums.ViewModeEnum Implements IUpdateableBaseViewModel.ViewMode
+    Public Overridable Property Modified As Boolean
 
     ''' <summary>
     ''' The default performs no save and returns an empty reply.

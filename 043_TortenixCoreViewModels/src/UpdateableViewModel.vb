@@ -19,7 +19,7 @@ Partial Public MustInherit Class UpdateableViewModel
   ''' Setting True marks an unchanged model as modified even when this flag is already True,
   ''' because that check runs before the change test below.
   ''' </summary>
-  Public Overrides Property Modified As Boolean
+  Public Overrides Property Modified As Boolean Implements IUpdateableViewModel.Modified
     Get
       Return m_Modified
     End Get

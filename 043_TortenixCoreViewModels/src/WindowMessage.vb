@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Message routed between windows. ContainerID is a plain Guid, so a message always carries one.
 ''' </summary>
-Public Class WindowMessage
+Partial Public Class WindowMessage
     Public Enum WindowMessageTypeEnum
         SystemClosing
         RecordCardAmended

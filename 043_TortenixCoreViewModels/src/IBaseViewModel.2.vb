@@ -1,0 +1,7 @@
+''' <summary>
+''' Base contract; GetValue reads a property by name, in typed and untyped overloads.
+''' </summary>
+Partial Public Interface IBaseViewModel
+
+
+End Interface

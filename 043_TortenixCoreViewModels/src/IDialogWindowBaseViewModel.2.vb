@@ -1,0 +1,4 @@
+Partial Public Interface IDialogWindowBaseViewModel
+    Inherits IDragAndDropCollectionViewModel, IDragAndDropViewModel
+
+End Interface

@@ -1,0 +1,4 @@
+Partial Public Interface IDisplayPanelChild
+
+
+End Interface

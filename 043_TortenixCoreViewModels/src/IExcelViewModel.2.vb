@@ -1,0 +1,4 @@
+Partial Public Interface IExcelViewModel
+
+
+End Interface

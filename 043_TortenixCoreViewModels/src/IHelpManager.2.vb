@@ -1,0 +1,4 @@
+Partial Public Interface IHelpManager
+
+
+End Interface

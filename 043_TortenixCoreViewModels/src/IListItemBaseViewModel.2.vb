@@ -1,0 +1,6 @@
+Imports Tortenix.Xperios.Core
+
+Partial Public Interface IListItemBaseViewModel
+    Inherits IUpdateableViewModel
+
+End Interface

@@ -1,0 +1,4 @@
+Imports System.Threading.Tasks
+
+Partial Public Interface INavigator
+End Interface

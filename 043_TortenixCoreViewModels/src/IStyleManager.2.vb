@@ -1,0 +1,3 @@
+Partial Public Interface IStyleManager
+    Function GetCurrentTheme() As String
+End Interface

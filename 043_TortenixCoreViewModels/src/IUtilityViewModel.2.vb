@@ -1,0 +1,5 @@
+''' <summary>
+''' Only member is MenuItem.
+''' </summary>
+Partial Public Interface IUtilityViewModel
+End Interface

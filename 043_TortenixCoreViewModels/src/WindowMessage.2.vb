@@ -1,0 +1,5 @@
+Imports Tortenix.Xperios.Core
+
+Partial Public Class WindowMessage
+
+End Class
