@@ -95,6 +95,8 @@ Public Class ContactActivityModel
         <Description("Task")> Task = 10
 
         <Description("Message With Email Notification")> MessageWithEmailNotification = 11
+        ' A secure message is the portal message with its email notification.
+        SendSecureMessage = MessageWithEmailNotification
         <Description("Message With Email and SMS Notification")> MessageWithEmailAndSMSNotification = 13
 
         <Description("PhoneCall")> PhoneCall = 2

@@ -16,6 +16,11 @@ Public Class DLInvoiceModel
         Outstanding = 1
         Disputed = 2
         Inreview = 3
+        ' The invoice lookup's names: None filters nothing, Unpaid is what is outstanding.
+        None = All
+        Unpaid = Outstanding
+        Draft = 4
+        Release = 5
     End Enum
 
     Public Sub New()

@@ -93,6 +93,9 @@ Public Class ServiceTypeModel
         ScheduledPurchases = 15
         <Description("Resource Purchases e.g. Licenses, Packages")>
         ResourcePurchases = 16
+        ' The hire lookups' names for the two resource hire categories.
+        Pupil = PupilResourceHire
+        School = OrganisationResourceHire
     End Enum
     Public Enum ServiceTypeCategorySetEnum
         AllServiceTypeCategory = 1

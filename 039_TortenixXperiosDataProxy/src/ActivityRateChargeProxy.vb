@@ -72,7 +72,7 @@ Partial Public Class ActivityRateChargeProxy
                         Return toreturn
                     End If
                 End If
-                For Each str In ActivityRateChargeModel.GetCreateSQLite(Me.UseMasterDatabase)
+                For Each str As String In ActivityRateChargeModel.GetCreateSQLite(Me.UseMasterDatabase)
                     LocalDatabase.ExecuteLocalSQL(str, conn.Connection)
                 Next
                 ' False means the table was created during this call and holds no cached rows.

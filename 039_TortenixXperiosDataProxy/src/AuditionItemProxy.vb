@@ -453,7 +453,7 @@ Partial Public Class AuditionItemProxy
 			If sRetVal.Success Then
 				' Only the models that were sent have their changes accepted; unchanged models are
 				' left as they are.
-				For Each Model As TortenixBaseModel In ModifiedAuditionItemModels
+				For Each Model As BaseModel In ModifiedAuditionItemModels
 					Model.AcceptAllChanges()
 				Next
 			End If

@@ -66,13 +66,14 @@ Public Class AzureBlobManagerProxy
     End Function
 
     Public Async Function GetConnectionStringAsync(AzureStoreAccount As AzureStoreAccountEnum) As Task(Of ServerObjectReplyContext(Of String))
+        Dim Result As ServerObjectReplyContext(Of String)
 
         Dim FunctionArgs As String = String.Format("AzureStoreAccount={0}", CStr(AzureStoreAccount))
         ' The flag applies to this one request and is cleared afterwards so later calls on
         ' this proxy go back to their normal database.
         Me.UseMasterDatabase = True
 
-        GetConnectionStringAsync = Await Me.GetObjectAsync(Of String)(
+        Result = Await Me.GetObjectAsync(Of String)(
             "AzureBlobManager/GetConnectionString",
             FunctionArgs
         )
@@ -80,6 +81,7 @@ Public Class AzureBlobManagerProxy
         ' The flag is reset only after the reply has been awaited.
         Me.UseMasterDatabase = False
 
+        Return Result
     End Function
 
     Public Async Function BlobExistsAsync(AzureStoreAccount As AzureStoreAccountEnum, CustomerNo As Integer, FolderName As String, BlobName As String) As Task(Of ServerObjectReplyContext(Of Long))
@@ -113,7 +115,7 @@ Public Class AzureBlobManagerProxy
             PublicResult.SetError("Save File", Ex)
         End Try
 
-        BlobExistsAsync = PublicResult
+        Return PublicResult
 
     End Function
 

@@ -4,7 +4,7 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ConsultationEventServiceTypeProxy
-  Inherits Tortenix.Xperios.Core.TortenixBaseProxy
+  Inherits TortenixBaseProxy
 
 #Region "Constructor(s)"
   Public Sub New()

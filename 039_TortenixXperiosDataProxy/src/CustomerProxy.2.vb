@@ -66,7 +66,7 @@ Partial Public Class CustomerProxy
 #End Region
 
 #Region "UpdateCustomerToSync"
-    Public Async Function UpdateCustomerToSyncAsync(RecordInSync As Boolean, CustomerModel As CustomerModel) As Task(Of ServerReplyContext) Implements ICustomerProxy.UpdateCustomerToSyncAsync
+    Public Async Function UpdateCustomerToSyncAsync(RecordInSync As Boolean, CustomerModel As CustomerModel) As Task(Of ServerReplyContext)
         ' A single model is wrapped in a one-item list so that the list method handles it.
         Return Await UpdateCustomerListToSyncAsync(RecordInSync, New List(Of CustomerModel) From {CustomerModel})
     End Function

@@ -160,7 +160,7 @@ Partial Public Class CustomerProxy
     ''' </summary>
     ''' <param name="Predicate"></param>
     ''' <returns></returns>
-    Public Async Function CustomerLookupAsync(Optional Predicate As String = "") As Task(Of ServerLKModelListReplyContext(Of LKCustomerModel)) Implements ICustomerProxy.CustomerLookupAsync
+    Public Async Function CustomerLookupAsync(Optional Predicate As String = "") As Task(Of ServerLKModelListReplyContext(Of LKCustomerModel))
 
         Dim ReplyContext As New ServerLKModelListReplyContext(Of LKCustomerModel)
         Dim LookupList As New List(Of LKCustomerModel)

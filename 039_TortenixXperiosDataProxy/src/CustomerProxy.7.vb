@@ -9,7 +9,7 @@ Partial Public Class CustomerProxy
 
     Implements ICustomerProxy
 
-    Public Async Function GetCustomerModelAsync(ByVal CustomerID As Guid, ByVal IncludeContact As Boolean) As Task(Of ServerModelReplyContext(Of CustomerModel)) Implements ICustomerProxy.GetCustomerModelAsync
+    Public Async Function GetCustomerModelAsync(ByVal CustomerID As Guid, ByVal IncludeContact As Boolean) As Task(Of ServerModelReplyContext(Of CustomerModel))
         ' The Guid is written in its 36-character hyphenated form, and the Boolean as "True" or
         ' "False", e.g. "CustomerID=…&IncludeContact=False".
         Dim Parms = $"CustomerID={CustomerID}&IncludeContact={IncludeContact}"
@@ -19,32 +19,32 @@ Partial Public Class CustomerProxy
         Return Reply
     End Function
 
-    Public Async Function GetCustomerModelListByCustomerIDAsync(CustomerID As Guid) As Task(Of ServerModelListReplyContext(Of CustomerModel)) Implements ICustomerProxy.GetCustomerModelListByCustomerIDAsync
+    Public Async Function GetCustomerModelListByCustomerIDAsync(CustomerID As Guid) As Task(Of ServerModelListReplyContext(Of CustomerModel))
         Dim Parms = $"CustomerID={CustomerID}" & vbTab & vbTab
         Dim Reply = Await GetModelListAsync(Of CustomerModel)($"Customer/GetCustomerModelListByCustomerID", Parms).ConfigureAwait(False)
         Return Reply
     End Function
 
-    Public Async Function GetCustomerModelListByCustomerNoAsync(CustomerNo As Integer) As Task(Of ServerModelListReplyContext(Of CustomerModel)) Implements ICustomerProxy.GetCustomerModelListByCustomerNoAsync
+    Public Async Function GetCustomerModelListByCustomerNoAsync(CustomerNo As Integer) As Task(Of ServerModelListReplyContext(Of CustomerModel))
         Dim Parms = $"CustomerNo={CustomerNo}"
         Dim Reply = Await GetModelListAsync(Of CustomerModel)($"Customer/GetCustomerModelListByCustomerNo", Parms).ConfigureAwait(False)
         Return Reply
     End Function
 
-    Public Async Function GetCustomerModelListByCustomerPrefixAsync(CustomerPrefix As String) As Task(Of ServerModelListReplyContext(Of CustomerModel)) Implements ICustomerProxy.GetCustomerModelListByCustomerPrefixAsync
+    Public Async Function GetCustomerModelListByCustomerPrefixAsync(CustomerPrefix As String) As Task(Of ServerModelListReplyContext(Of CustomerModel))
         ' A Nothing prefix is interpolated as an empty string, giving "CustomerPrefix=".
         Dim Parms = $"CustomerPrefix={CustomerPrefix}"
         Dim Reply = Await GetModelListAsync(Of CustomerModel)($"Customer/GetCustomerModelListByCustomerPrefix", Parms).ConfigureAwait(False)
         Return Reply
     End Function
 
-    Public Async Function GetCustomerModelListByCustomerSuffixAsync(CustomerSuffix As String) As Task(Of ServerModelListReplyContext(Of CustomerModel)) Implements ICustomerProxy.GetCustomerModelListByCustomerSuffixAsync
+    Public Async Function GetCustomerModelListByCustomerSuffixAsync(CustomerSuffix As String) As Task(Of ServerModelListReplyContext(Of CustomerModel))
         Dim Parms = $"CustomerSuffix={CustomerSuffix}"
         Dim Reply = Await GetModelListAsync(Of CustomerModel)($"Customer/GetCustomerModelListByCustomerSuffix", Parms).ConfigureAwait(False)
         Return Reply
     End Function
 
-    Public Async Function GetCustomerModelListByContactNameContactIDAsync(ByVal ContactName As String, ByVal ContactID As Guid) As Task(Of ServerModelListReplyContext(Of CustomerModel)) Implements ICustomerProxy.GetCustomerModelListByContactNameContactIDAsync
+    Public Async Function GetCustomerModelListByContactNameContactIDAsync(ByVal ContactName As String, ByVal ContactID As Guid) As Task(Of ServerModelListReplyContext(Of CustomerModel))
         ' Name and identifier are joined with "&" in one string, so both are always sent together
         ' even when ContactName is empty.
         Dim Parms = $"ContactName={ContactName}&ContactID={ContactID}"

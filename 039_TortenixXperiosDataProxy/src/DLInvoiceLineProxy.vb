@@ -91,19 +91,19 @@ Partial Public Class DLInvoiceLineProxy
         ' All four fetchers send "Name=value" followed by two tab characters; keep this shape when
         ' adding one.
         Dim sParams As String = String.Format("TransID={0}" + vbTab + vbTab, TransID)
-        GetDLInvoiceLineModelListByTransIDAsync = Await GetModelListAsync(Of DLInvoiceLineModel)("DLInvoiceLine/GetDLInvoiceLineModelListByTransID", sParams).ConfigureAwait(False)
+        Return Await GetModelListAsync(Of DLInvoiceLineModel)("DLInvoiceLine/GetDLInvoiceLineModelListByTransID", sParams).ConfigureAwait(False)
     End Function
     Public Async Function GetDLInvoiceLineModelListByLedgerCodeAsync(LedgerCode As Guid) As Task(Of ServerModelListReplyContext(Of DLInvoiceLineModel))
         Dim sParams As String = String.Format("LedgerCode={0}" + vbTab + vbTab, LedgerCode)
-        GetDLInvoiceLineModelListByLedgerCodeAsync = Await GetModelListAsync(Of DLInvoiceLineModel)("DLInvoiceLine/GetDLInvoiceLineModelListByLedgerCode", sParams).ConfigureAwait(False)
+        Return Await GetModelListAsync(Of DLInvoiceLineModel)("DLInvoiceLine/GetDLInvoiceLineModelListByLedgerCode", sParams).ConfigureAwait(False)
     End Function
     Public Async Function GetDLInvoiceLineModelListByPupilIDAsync(PupilID As Guid) As Task(Of ServerModelListReplyContext(Of DLInvoiceLineModel))
         Dim sParams As String = String.Format("PupilID={0}" + vbTab + vbTab, PupilID)
-        GetDLInvoiceLineModelListByPupilIDAsync = Await GetModelListAsync(Of DLInvoiceLineModel)("DLInvoiceLine/GetDLInvoiceLineModelListByPupilID", sParams).ConfigureAwait(False)
+        Return Await GetModelListAsync(Of DLInvoiceLineModel)("DLInvoiceLine/GetDLInvoiceLineModelListByPupilID", sParams).ConfigureAwait(False)
     End Function
     Public Async Function GetDLInvoiceLineModelListByRemissionAsync(Remission As Guid) As Task(Of ServerModelListReplyContext(Of DLInvoiceLineModel))
         Dim sParams As String = String.Format("Remission={0}" + vbTab + vbTab, Remission)
-        GetDLInvoiceLineModelListByRemissionAsync = Await GetModelListAsync(Of DLInvoiceLineModel)("DLInvoiceLine/GetDLInvoiceLineModelListByRemission", sParams).ConfigureAwait(False)
+        Return Await GetModelListAsync(Of DLInvoiceLineModel)("DLInvoiceLine/GetDLInvoiceLineModelListByRemission", sParams).ConfigureAwait(False)
     End Function
 
 

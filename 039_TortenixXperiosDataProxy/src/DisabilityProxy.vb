@@ -37,7 +37,7 @@ Public Class DisabilityProxy
             strTableName = strTableName & "Master"
         End If
 
-        Using dbc As New Tortenix.Xperios.DataProxy.DatabaseConnection
+        Using dbc As New Tortenix.Xperios.Shared.DataProxy.DatabaseConnection
 
 
             Dim intVersion As Integer = 1

@@ -4,7 +4,7 @@ Imports System.Net.Http
 Imports Tortenix.Xperios.Models
 
 Partial Public Class EventProxy
-    Inherits Tortenix.Xperios.Core.TortenixBaseProxy
+    Inherits TortenixBaseProxy
 
 
 #Region "EventModel"

@@ -6,7 +6,7 @@ Imports Tortenix.Xperios.Shared.DataProxy
 
 
 Public Class FunctionLogProxy
-    Inherits TortenixBaseProxy
+    Inherits Tortenix.Xperios.Shared.DataProxy.TortenixBaseProxy
 
     Public Sub New()
 

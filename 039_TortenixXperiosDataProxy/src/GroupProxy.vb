@@ -3,7 +3,7 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class GroupProxy
-	Inherits Core.TortenixBaseProxy
+	Inherits TortenixBaseProxy
 
 #Region "Constructors"
 	Public Sub New()

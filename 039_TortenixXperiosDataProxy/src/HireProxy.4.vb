@@ -22,7 +22,7 @@ Partial Public Class HireProxy
 		' The parameter string is not JSON despite its name. It is Name=value, with the Guid in
 		' its default hyphenated form, then two tab characters. For example, LeaveReason= (12
 		' characters) plus 36 plus 2 gives 50 characters.
-		GetHireModelListByLeaveReasonAsync = Await GetModelListAsync(Of HireModel)("Hire/GetHireModelListByLeaveReason", JSONString).ConfigureAwait(False)
+		Return Await GetModelListAsync(Of HireModel)("Hire/GetHireModelListByLeaveReason", JSONString).ConfigureAwait(False)
 
 	End Function
 
@@ -36,7 +36,7 @@ Partial Public Class HireProxy
 
 		' Because of ConfigureAwait(False), any code added after this await may run off the
 		' caller's synchronization context, so it must not touch UI state.
-		GetHireModelListByAdditionalInformationFormAsync = Await GetModelListAsync(Of HireModel)("Hire/GetHireModelListByAdditionalInformationForm", JSONString).ConfigureAwait(False)
+		Return Await GetModelListAsync(Of HireModel)("Hire/GetHireModelListByAdditionalInformationForm", JSONString).ConfigureAwait(False)
 
 	End Function
 
@@ -50,7 +50,7 @@ Partial Public Class HireProxy
 
 		' The key and the path both use PupilID. The other filters build the same Name=value plus
 		' two tabs shape.
-		GetHireModelListByPupilIDAsync = Await GetModelListAsync(Of HireModel)("Hire/GetHireModelListByPupilID", JSONString).ConfigureAwait(False)
+		Return Await GetModelListAsync(Of HireModel)("Hire/GetHireModelListByPupilID", JSONString).ConfigureAwait(False)
 
 	End Function
 
@@ -62,7 +62,7 @@ Partial Public Class HireProxy
 		'Checked
 		Dim JSONString As String = $"Remission={Remission}{vbTab}{vbTab}"
 
-		GetHireModelListByRemissionAsync = Await GetModelListAsync(Of HireModel)("Hire/GetHireModelListByRemission", JSONString).ConfigureAwait(False)
+		Return Await GetModelListAsync(Of HireModel)("Hire/GetHireModelListByRemission", JSONString).ConfigureAwait(False)
 
 	End Function
 
@@ -74,7 +74,7 @@ Partial Public Class HireProxy
 		'Checked
 		Dim JSONString As String = $"ResourceGroup={ResourceGroup}{vbTab}{vbTab}"
 
-		GetHireModelListByResourceGroupAsync = Await GetModelListAsync(Of HireModel)("Hire/GetHireModelListByResourceGroup", JSONString).ConfigureAwait(False)
+		Return Await GetModelListAsync(Of HireModel)("Hire/GetHireModelListByResourceGroup", JSONString).ConfigureAwait(False)
 
 	End Function
 
@@ -86,7 +86,7 @@ Partial Public Class HireProxy
 		'Checked
 		Dim JSONString As String = $"ResourceType={ResourceType}{vbTab}{vbTab}"
 
-		GetHireModelListByResourceTypeAsync = Await GetModelListAsync(Of HireModel)("Hire/GetHireModelListByResourceType", JSONString).ConfigureAwait(False)
+		Return Await GetModelListAsync(Of HireModel)("Hire/GetHireModelListByResourceType", JSONString).ConfigureAwait(False)
 
 	End Function
 
@@ -100,7 +100,7 @@ Partial Public Class HireProxy
 
 		' The parameter string is empty, so this request carries no filter value. The reply is
 		' typed as Hire_ProgressSchoolHiresModel rather than HireModel.
-		ProgressSchoolHiresAsync = Await GetModelListAsync(Of Hire_ProgressSchoolHiresModel)("Hire/ProgressSchoolHires", JSONString).ConfigureAwait(False)
+		Return Await GetModelListAsync(Of Hire_ProgressSchoolHiresModel)("Hire/ProgressSchoolHires", JSONString).ConfigureAwait(False)
 
 	End Function
 

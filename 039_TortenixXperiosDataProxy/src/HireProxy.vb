@@ -298,7 +298,7 @@ Partial Public Class HireProxy
         Dim Params As String = $"HireID={HireID}&AcademicYearTerm={AcademicYearTerm}"
         ' ConfigureAwait(False) lets the continuation run off the caller's context, so nothing
         ' after the await may rely on that context.
-        GetActiveTermsAsync = Await GetModelListAsync(Of Hire_GetActiveTermsModel)("Hire/GetActiveTerms", Params).ConfigureAwait(False)
+        Return Await GetModelListAsync(Of Hire_GetActiveTermsModel)("Hire/GetActiveTerms", Params).ConfigureAwait(False)
     End Function
 #End Region
 
@@ -306,7 +306,7 @@ Partial Public Class HireProxy
     Async Function GetHireModelListByAcademicYearAsync(AcademicYear As Guid) As _
          Task(Of ServerModelListReplyContext(Of HireModel))
         Dim Params As String = $"AcademicYear={AcademicYear}" & vbTab & vbTab
-        GetHireModelListByAcademicYearAsync = Await GetModelListAsync(Of HireModel)("Hire/GetHireModelListByAcademicYear", Params).ConfigureAwait(False)
+        Return Await GetModelListAsync(Of HireModel)("Hire/GetHireModelListByAcademicYear", Params).ConfigureAwait(False)
     End Function
 
 #End Region

@@ -66,7 +66,7 @@ Partial Public Class IssueTeamMemberProxy
                 ' GetCreateSQLite can return several statements, which run in order on the same
                 ' connection.
                 Dim sqlStatements = IssueTeamMemberModel.GetCreateSQLite(UseMasterDatabase)
-				For Each sql In sqlStatements
+				For Each sql As String In sqlStatements
 					LocalDatabase.ExecuteLocalSQL(sql, con.Connection)
 				Next
 				rv.ReplyObject = False

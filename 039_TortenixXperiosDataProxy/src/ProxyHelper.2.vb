@@ -1,10 +1,5 @@
 Imports Tortenix.Xperios.Core.DataEnums
 
-Public Class ProxyHelper
-
-    ''' <summary>
-    ''' When InMemoryDB, BaseProxy omits request details from HTTP error replies.
-    ''' </summary>
-    Public Shared DataMgrInstance As DataMgrInstanceEnum = DataMgrInstanceEnum.FileBased
+Partial Public Class ProxyHelper
 
 End Class

@@ -1,6 +1,6 @@
 Imports Tortenix.Xperios.Core
 
-Public Class ProxyHelper
+Partial Public Class ProxyHelper
 
   Public Shared Property DataProxyAssembly As Reflection.Assembly
   Public Shared Property CustomerNo As Integer

@@ -61,7 +61,7 @@ Public Class ReportCommentProxy
 
 
 				Dim CreateStatements = ReportCommentModel.GetCreateSQLite(Me.UseMasterDatabase)
-				For Each SQL In CreateStatements
+				For Each SQL As String In CreateStatements
 					LocalDatabase.ExecuteLocalSQL(SQL, DB.Connection)
 				Next
 				OkContext.ReplyObject = False

@@ -73,7 +73,7 @@ Public Class ResourceRepairProxy
 
                 Dim SQLCommand As List(Of String) = ResourceRepairModel.GetCreateSQLite(Me.UseMasterDatabase)
 
-                For Each Command In SQLCommand
+                For Each Command As String In SQLCommand
                     LocalDatabase.ExecuteLocalSQL(Command, DatabaseConnection.Connection)
                 Next
                 ' False tells the caller that the table was just created and is empty. True means

@@ -81,7 +81,7 @@ Partial Public Class ServiceTypeProxy
 
                         Catch ex As Exception
                             replyContext.Success = False
-                            replyContext.ErrorContext = Tortenix.Xperios.DataProxy.ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
+                            replyContext.ErrorContext = Tortenix.Xperios.Shared.DataProxy.ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                             replyContext.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(cmd)
 
                         End Try
@@ -94,7 +94,7 @@ Partial Public Class ServiceTypeProxy
 
                         Catch ex As Exception
                             replyContext.Success = False
-                            replyContext.ErrorContext = Tortenix.Xperios.DataProxy.ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
+                            replyContext.ErrorContext = Tortenix.Xperios.Shared.DataProxy.ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
                             replyContext.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(cmd)
 
                         End Try

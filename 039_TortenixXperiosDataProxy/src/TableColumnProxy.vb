@@ -11,7 +11,7 @@ Imports Tortenix.Core.DataEnums
 ''' endpoints.
 ''' </summary>
 Public Class TableColumnProxy
-    Inherits TortenixBaseProxy
+    Inherits Tortenix.Xperios.Shared.DataProxy.TortenixBaseProxy
     Public Sub New()
         MyBase.New()
     End Sub
@@ -450,9 +450,11 @@ Public Class TableColumnProxy
                     cmd.CommandType = CommandType.Text
 
                     Using sdr As Microsoft.Data.Sqlite.SqliteDataReader = Await cmd.ExecuteReaderAsync
+                        Dim LookupList As New List(Of LKTableColumnModel)
                         While sdr.Read
-                            ReplyContext.ModelList.Add(ReadLookup(sdr))
+                            LookupList.Add(ReadLookup(sdr))
                         End While
+                        ReplyContext.ModelList = LookupList
                         Return ReplyContext
                     End Using
 

@@ -10,7 +10,7 @@ Imports Tortenix.Xperios.Shared.DataProxy.LocalDatabase
 ''' The proxy class for working with the Table Model class.
 ''' </summary>
 Public Class TableProxy
-    Inherits TortenixBaseProxy
+    Inherits Tortenix.Xperios.Shared.DataProxy.TortenixBaseProxy
 
 
     Public Sub New()
@@ -370,9 +370,11 @@ Public Class TableProxy
 
                 Try
                     Using sdr As SqliteDataReader = Await sdrCommand.ExecuteReaderAsync
+                        Dim LookupList As New List(Of LKTableModel)
                         While sdr.Read
-                            tCR.ModelList.Add(TableProxy.ReadLookup(sdr))
+                            LookupList.Add(TableProxy.ReadLookup(sdr))
                         End While
+                        tCR.ModelList = LookupList
                     End Using
                 Catch ex As Exception
                     tCR.Success = False

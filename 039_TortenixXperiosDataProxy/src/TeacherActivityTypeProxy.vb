@@ -56,7 +56,7 @@ Partial Public Class TeacherActivityTypeProxy
                 ReplyContext = ReplyParmaters.AsServerObjectReplyContext(Of Boolean)(False)
                 Return ReplyContext
             End If
-            Dim tableExists = Tortenix.Xperios.Core.LocalDatabase.TableExists(localTableName, ld.Connection)
+            Dim tableExists = LocalDatabase.TableExists(localTableName, ld.Connection)
             If Not tableExists.Success Then Return tableExists
 
             ' Both conditions are needed. A matching version with a missing table still falls

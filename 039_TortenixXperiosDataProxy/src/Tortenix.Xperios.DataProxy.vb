@@ -5,7 +5,7 @@ Imports Tortenix.Xperios.Shared.DataProxy
 Imports System.Data.Common
 
 Public Class TableColumnEnumValuesProxy
-	Inherits TortenixBaseProxy
+	Inherits Tortenix.Xperios.Shared.DataProxy.TortenixBaseProxy
 	Public Sub New()
 		
 	End Sub
@@ -334,9 +334,11 @@ Public Class TableColumnEnumValuesProxy
 				Try
 					tsk.CommandType = CommandType.Text
 					Using sdr As SqliteDataReader = Await tsk.ExecuteReaderAsync
+						Dim LookupList As New List(Of LKTableColumnEnumValuesModel)
 						While sdr.Read
-							_rc.ModelList.Add(ReadLookup(sdr))
+							LookupList.Add(ReadLookup(sdr))
 						End While
+						_rc.ModelList = LookupList
 					End Using
 				Catch ex As Exception
 					_rc.Success = False

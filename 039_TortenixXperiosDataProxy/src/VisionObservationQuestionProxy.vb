@@ -165,7 +165,7 @@ Partial Public Class VisionObservationQuestionProxy
     ''' </summary>
     Public Async Function UpdateVisionObservationQuestionToSyncAsync(ByVal RecordInSync As Boolean, ByVal VisionObservationQuestionModel As VisionObservationQuestionModel) As Task(Of ServerReplyContext)
 
-        UpdateVisionObservationQuestionToSyncAsync = Await UpdateVisionObservationQuestionListToSyncAsync(RecordInSync, New List(Of VisionObservationQuestionModel) From {VisionObservationQuestionModel})
+        Return Await UpdateVisionObservationQuestionListToSyncAsync(RecordInSync, New List(Of VisionObservationQuestionModel) From {VisionObservationQuestionModel})
 
     End Function
 
@@ -520,8 +520,9 @@ Partial Public Class VisionObservationQuestionProxy
     ''' back to ordering by description.
     ''' </summary>
     Public Async Function VisionObservationQuestionLookupAsync(Optional ByVal Predicate As String = "") As Task(Of ServerLKModelListReplyContext(Of LKVisionObservationQuestionModel))
+        Dim Result As ServerLKModelListReplyContext(Of LKVisionObservationQuestionModel)
 
-        VisionObservationQuestionLookupAsync = New ServerLKModelListReplyContext(Of LKVisionObservationQuestionModel)
+        Result = New ServerLKModelListReplyContext(Of LKVisionObservationQuestionModel)
         Dim ModelList As New List(Of LKVisionObservationQuestionModel)
 
 
@@ -562,12 +563,12 @@ Partial Public Class VisionObservationQuestionProxy
                             End While
                         End Using
 
-                        VisionObservationQuestionLookupAsync.ModelList = ModelList
+                        Result.ModelList = ModelList
 
                     Catch ex As Exception
-                        VisionObservationQuestionLookupAsync.Success = False
-                        VisionObservationQuestionLookupAsync.ErrorContext = ProxyHelper.GetErrorContext(ex, Reflection.MethodInfo.GetCurrentMethod.ToString)
-                        VisionObservationQuestionLookupAsync.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(sqlc)
+                        Result.Success = False
+                        Result.ErrorContext = ProxyHelper.GetErrorContext(ex, Reflection.MethodInfo.GetCurrentMethod.ToString)
+                        Result.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(sqlc)
                     End Try
 
                 End With
@@ -576,11 +577,13 @@ Partial Public Class VisionObservationQuestionProxy
 
         End Using
 
+        Return Result
     End Function
 
     Public Async Function VisionObservationQuestionLookupItemAsync(ByVal VisionObservationQuestion As Guid) As Task(Of ServerLKModelReplyContext(Of LKVisionObservationQuestionModel))
+        Dim Result As ServerLKModelReplyContext(Of LKVisionObservationQuestionModel)
 
-        VisionObservationQuestionLookupItemAsync = New ServerLKModelReplyContext(Of LKVisionObservationQuestionModel)
+        Result = New ServerLKModelReplyContext(Of LKVisionObservationQuestionModel)
 
         Dim TableName As String = If(UseMasterDatabase, "tblVisionObservationQuestionMaster", "tblVisionObservationQuestion")
 
@@ -589,11 +592,12 @@ Partial Public Class VisionObservationQuestionProxy
         ' while the lookup still succeeds.
         Dim getLookupResult As ServerLKModelListReplyContext(Of LKVisionObservationQuestionModel) = Await VisionObservationQuestionLookupAsync(String.Format(TableName & ".VisionObservationQuestion = '{0}'", VisionObservationQuestion))
         If getLookupResult.Success Then
-            VisionObservationQuestionLookupItemAsync.Model = getLookupResult.ModelList.FirstOrDefault
+            Result.Model = getLookupResult.ModelList.FirstOrDefault
         Else
-            VisionObservationQuestionLookupItemAsync.SetError(getLookupResult.ErrorContext, "")
+            Result.SetError(getLookupResult.ErrorContext, "")
         End If
 
+        Return Result
     End Function
 
 #End Region
@@ -607,7 +611,7 @@ Partial Public Class VisionObservationQuestionProxy
 
         ' Returns every question in the category not marked deleted. An unknown category gives an
         ' empty list.
-        VisionObservationQuestionLookupByVisionObservationCategoryAsync = Await VisionObservationQuestionLookupAsync(String.Format("{0}.VisionObservationCategory = '{1}'", TableName, VisionObservationCategory))
+        Return Await VisionObservationQuestionLookupAsync(String.Format("{0}.VisionObservationCategory = '{1}'", TableName, VisionObservationCategory))
 
     End Function
 
@@ -624,7 +628,7 @@ Partial Public Class VisionObservationQuestionProxy
         ' list.
         Dim urlSuffix As String = String.Format("IncludeArchive={0}&Offset={1}&Take={2}", IncludeArchive, Offset, Take)
 
-        GetVisionObservationQuestionModelListAsync = Await GetModelListAsync(Of VisionObservationQuestionModel)("VisionObservationQuestion/GetVisionObservationQuestionModelList", urlSuffix).ConfigureAwait(False)
+        Return Await GetModelListAsync(Of VisionObservationQuestionModel)("VisionObservationQuestion/GetVisionObservationQuestionModelList", urlSuffix).ConfigureAwait(False)
 
     End Function
 
@@ -634,7 +638,7 @@ Partial Public Class VisionObservationQuestionProxy
         ' "VisionObservationQuestion=".
         Dim urlSuffix As String = String.Format("VisionObservationQuestion={0}", VisionObservationQuestion)
 
-        GetVisionObservationQuestionModelAsync = Await GetModelAsync(Of VisionObservationQuestionModel)("VisionObservationQuestion", urlSuffix).ConfigureAwait(False)
+        Return Await GetModelAsync(Of VisionObservationQuestionModel)("VisionObservationQuestion", urlSuffix).ConfigureAwait(False)
 
     End Function
 
@@ -651,17 +655,20 @@ Partial Public Class VisionObservationQuestionProxy
 #Region " Update VisionObservationQuestion Function "
 
     Public Async Function UpdateVisionObservationQuestionModelAsync(VisionObservationQuestionModel As VisionObservationQuestionModel) As Task(Of ServerReplyContext)
+        Dim Result As ServerReplyContext
 
-        UpdateVisionObservationQuestionModelAsync = Await UpdateModelAsync(Of VisionObservationQuestionModel)("VisionObservationQuestion", VisionObservationQuestionModel).ConfigureAwait(False)
+        Result = Await UpdateModelAsync(Of VisionObservationQuestionModel)("VisionObservationQuestion", VisionObservationQuestionModel).ConfigureAwait(False)
         ' Change flags are accepted only after the server reports success, so a failed send leaves
         ' the model still marked as changed.
-        If UpdateVisionObservationQuestionModelAsync.Success Then
+        If Result.Success Then
             VisionObservationQuestionModel.AcceptAllChanges()
         End If
 
+        Return Result
     End Function
 
     Public Async Function UpdateVisionObservationQuestionModelListAsync(VisionObservationQuestionModels As List(Of VisionObservationQuestionModel)) As Task(Of ServerReplyContext)
+        Dim Result As ServerReplyContext
 
         ' An empty list returns a new reply without any server call. When the list has items but
         ' none are added, modified or deleted, an empty list is still sent.
@@ -675,8 +682,8 @@ Partial Public Class VisionObservationQuestionProxy
             ' enumerating the query again after the send would find nothing to accept.
             Dim DataAsList As List(Of VisionObservationQuestionModel) = newData.ToList
 
-            UpdateVisionObservationQuestionModelListAsync = Await UpdateModelListAsync(Of VisionObservationQuestionModel)("VisionObservationQuestion", DataAsList).ConfigureAwait(False)
-            If UpdateVisionObservationQuestionModelListAsync.Success Then
+            Result = Await UpdateModelListAsync(Of VisionObservationQuestionModel)("VisionObservationQuestion", DataAsList).ConfigureAwait(False)
+            If Result.Success Then
                 ' Accept changes on all those sent to the server
                 For Each item0 As VisionObservationQuestionModel In DataAsList
                     item0.AcceptAllChanges()
@@ -684,10 +691,11 @@ Partial Public Class VisionObservationQuestionProxy
             End If
 
         Else
-            UpdateVisionObservationQuestionModelListAsync = New ServerReplyContext
+            Result = New ServerReplyContext
         End If
 
 
+        Return Result
     End Function
 
 #End Region

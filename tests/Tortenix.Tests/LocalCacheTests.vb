@@ -5,6 +5,7 @@ Imports Xunit
 
 ' The local SQLite cache (054 LocalDatabase): opened offline it gets a fresh schema, keeps the rows
 ' stored in it across a reopen, and throws away a file written under another schema version.
+<Collection("LocalDatabase")>
 Public Class LocalCacheTests
 
     Private Shared Function NewCacheFolder() As String

@@ -1,0 +1,112 @@
+Imports System.IO
+Imports Tortenix.Xperios.DataProxy
+Imports Tortenix.Xperios.Models
+Imports Tortenix.Xperios.Shared.DataProxy
+Imports Xunit
+
+' The Xperios proxies (039) on the local SQLite cache: a proxy builds its table in the cache that
+' LocalDatabase opened, stores rows through its ...ToSync methods and reads them back through its
+' lookup, so that a table script that does not fit the proxy's SQL fails here.
+<Collection("LocalDatabase")>
+Public Class XperiosProxyTests
+
+    Private Shared Async Function OpenCacheAsync(CustomerNo As Integer) As Task
+        LocalDatabase.LocalDatabasePath = Path.Combine(Path.GetTempPath(), "tortenix-proxycache-" & Guid.NewGuid.ToString("N"))
+        LocalDatabase.IsMobile = False
+        ' Offline, the check for a cloud copy fails without a request and a fresh schema is made.
+        Tortenix.Core.BaseProxy.WorkOffline = True
+        Dim Opened = Await LocalDatabase.OpenLocalDatabase(CustomerNo, False)
+        Assert.True(Opened.Success, Opened.ErrorContext?.Message)
+    End Function
+
+    <Fact>
+    Public Async Function AcademicYearTermsStoredForSyncReadBackThroughLookup() As Task
+        Await OpenCacheAsync(200101)
+        Using Proxy As New AcademicYearTermProxy(False)
+            ' The first check builds the table; the second finds it at its version.
+            Dim Built = Proxy.ValidateLocalTable()
+            Assert.True(Built.Success, Built.ErrorContext?.Message)
+            Assert.False(Built.ReplyObject)
+            Assert.True(Proxy.ValidateLocalTable().ReplyObject)
+
+            Dim Year As Guid = Guid.NewGuid
+            Dim Autumn As New AcademicYearTermModel With {.AcademicYear = Year, .AcademicYearTermDsc = "Autumn", .TermNo = 1,
+                .FromDate = New Date(2024, 9, 2), .ToDate = New Date(2024, 12, 20), .DefaultFirstSession = New Date(2024, 9, 9),
+                .DefaultSessions = 12, .BreakFromDate = New Date(2024, 10, 28), .BreakToDate = New Date(2024, 11, 1)}
+            Dim Spring As New AcademicYearTermModel With {.AcademicYear = Year, .AcademicYearTermDsc = "Spring", .TermNo = 2,
+                .FromDate = New Date(2025, 1, 6), .ToDate = New Date(2025, 4, 4), .DefaultFirstSession = New Date(2025, 1, 13),
+                .DefaultSessions = 11}
+            Dim Stored = Await Proxy.UpdateAcademicYearTermListToSyncAsync(True, New List(Of AcademicYearTermModel) From {Spring, Autumn})
+            Assert.True(Stored.Success, Stored.ErrorContext?.Message)
+
+            Dim Lookup = Await Proxy.AcademicYearTermLookupAsync()
+            Assert.True(Lookup.Success, Lookup.ErrorContext?.Message)
+            ' Sorted by description when no sort order is configured.
+            Assert.Equal({"Autumn", "Spring"}, Lookup.ModelList.Select(Function(m) m.AcademicYearTermDsc).ToArray)
+            Dim Read = Lookup.ModelList(0)
+            Assert.Equal(Autumn.AcademicYearTerm, Read.AcademicYearTerm)
+            Assert.Equal(Year, Read.AcademicYear)
+            Assert.Equal(CByte(1), Read.TermNo)
+            Assert.Equal(New Date(2024, 12, 20), Read.ToDate)
+            Assert.Equal(CByte(12), Read.DefaultSessions)
+            Assert.Equal(New Date(2024, 10, 28), Read.BreakFromDate.Value)
+            Assert.Null(Lookup.ModelList(1).BreakFromDate)
+        End Using
+        Await LocalDatabase.CloseConnections()
+    End Function
+
+    <Fact>
+    Public Async Function StoringAKeyAgainUpdatesItAndADeleteNotInSyncOnlyHidesIt() As Task
+        Await OpenCacheAsync(200102)
+        Using Proxy As New AcademicYearTermProxy(False)
+            Assert.True(Proxy.ValidateLocalTable().Success)
+            Dim Term As New AcademicYearTermModel With {.AcademicYear = Guid.NewGuid, .AcademicYearTermDsc = "Summer", .TermNo = 3}
+            Assert.True((Await Proxy.UpdateAcademicYearTermToSyncAsync(True, Term)).Success)
+            Term.AcademicYearTermDsc = "Summer term"
+            Assert.True((Await Proxy.UpdateAcademicYearTermToSyncAsync(True, Term)).Success)
+
+            Dim Item = Await Proxy.AcademicYearTermLookupItemAsync(Term.AcademicYearTerm)
+            Assert.True(Item.Success, Item.ErrorContext?.Message)
+            Assert.Equal("Summer term", Item.Model.AcademicYearTermDsc)
+            Assert.Equal(1, (Await Proxy.AcademicYearTermLookupAsync()).ModelList.Count)
+
+            ' Not in sync: the row is only flagged deleted, so the lookup no longer lists it
+            ' while the table still holds it.
+            Assert.True((Await Proxy.DeleteAcademicYearTermToSyncAsync(False, Term.AcademicYearTerm)).Success)
+            Assert.Empty((Await Proxy.AcademicYearTermLookupAsync()).ModelList)
+            Using Db As New DatabaseConnection
+                Using Cmd As New Microsoft.Data.Sqlite.SqliteCommand("Select count(*) from tblAcademicYearTerm where RecordDeleted = 1", Db.Connection)
+                    Assert.Equal(1L, CLng(Cmd.ExecuteScalar()))
+                End Using
+            End Using
+        End Using
+        Await LocalDatabase.CloseConnections()
+    End Function
+
+    <Fact>
+    Public Async Function PupilExamsStoredForSyncReadBackThroughLookup() As Task
+        Await OpenCacheAsync(200103)
+        Using Proxy As New PupilExamProxy(False)
+            Dim Built = Proxy.ValidateLocalTable()
+            Assert.True(Built.Success, Built.ErrorContext?.Message)
+            Dim Pupil As Guid = Guid.NewGuid
+            Dim Exam As New PupilExamModel With {.PupilID = Pupil, .ExamBoard = Guid.NewGuid, .ExamCode = "PIANO-5",
+                .RetakeNo = 1, .ExamFee = 62.5D, .DateOfExam = New Date(2025, 6, 14), .Accepted = True, .Grade = "5"}
+            Dim Stored = Await Proxy.UpdatePupilExamListToSyncAsync(True, New List(Of PupilExamModel) From {Exam})
+            Assert.True(Stored.Success, Stored.ErrorContext?.Message)
+
+            Dim Lookup = Await Proxy.PupilExamLookupAsync($"tblPupilExam.PupilID = '{Pupil}'")
+            Assert.True(Lookup.Success, Lookup.ErrorContext?.Message)
+            Dim Read = Assert.Single(Lookup.ModelList)
+            Assert.Equal(Exam.PupilExam, Read.PupilExam)
+            Assert.Equal("PIANO-5", Read.ExamCode)
+            Assert.Equal(62.5D, Read.ExamFee)
+            Assert.Equal(New Date(2025, 6, 14), Read.DateOfExam.Value)
+            Assert.Null(Read.TimeOfExam)
+            Assert.Null(Read.TeacherID)
+            Assert.True(Read.Accepted)
+        End Using
+        Await LocalDatabase.CloseConnections()
+    End Function
+
+End Class
