@@ -96,7 +96,7 @@ Public Class ContactActivity
             Dim m_ActivityList As List(Of Models.tblContactActivity) = New List(Of Models.tblContactActivity)
             m_ActivityList.Add(tblContactActivity)
 
-            Dim UpdateContext As UpdateContext = New Tortenix.DataObject.UpdateContext(CurrenttblUser.UserID)
+            Dim UpdateContext As UpdateContext = New Tortenix.DataObject.UpdateContext(CurrenttblUser.UserID, "")
 
 
             Provider.UpdateContactActivity(UpdateContext, m_ActivityList)

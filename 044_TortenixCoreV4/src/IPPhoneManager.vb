@@ -25,11 +25,18 @@ Public Class IPPhoneManager
 		Unknown = &HFFFFFFFFUI
 		Dialing = 1UI
 		Ringing = 3UI
+		' This phone's own device rings: an incoming call.
+		ReceivingCall = Ringing
 		Connected = 4UI
 		RemoteIdle = 9UI
 		Holding = 5UI
 		Idle = 0UI
 		Alerting = 2UI
+		' The names the call window reads: the far end rings, the call is answered, the far end
+		' hangs up.
+		Initiated = Alerting
+		Established = Connected
+		RemoteHungUp = RemoteIdle
 	End Enum
 
 	Public Sub New()
@@ -104,6 +111,7 @@ Public Class IPPhoneManager
 		' This is reached only when no exception was thrown, so events are wired even when login
 		' returned one of the codes that do not throw.
 		AddHandler m_vapi.OnCallConnectionEvent, AddressOf OnCallConnectionEvent
+		AddHandler m_vapi.OnAnswerCall, AddressOf OnAnswerCall
 	End Sub
 
 	Private Sub OnAnswerCall(ByVal source As Object, ByVal e As SelvatorEvent)

@@ -63,7 +63,7 @@ Public Class LookupCacheManager(Of T As Tortenix.Manager.DataObject.DataObjectLo
     Private Function getLookupCacheFilePath() As String
         'Cloud and local connections keep their caches in separate folders.
         Dim sDir As DirectoryInfo
-        If ConnectorSharedData.curConnection.ConnectionType = Connector.Connection.ConnectionTypeEnum.cGalaxy Then
+        If ConnectorSharedData.curConnection.ConnectionType = Connector.Connection.ConnectionTypeEnum.Cloud Then
             sDir = New IO.DirectoryInfo(System.IO.Path.Combine(System.IO.Path.Combine(CStr(TortenixUserSettings.GetUserSettingsDirectory), "LocalCache"), String.Format("Cloud_{0}", ConnectorSharedData.curConnection.TortenixCustomerNo)))
         Else
             sDir = New IO.DirectoryInfo(System.IO.Path.Combine(System.IO.Path.Combine(CStr(TortenixUserSettings.GetUserSettingsDirectory), "LocalCache"), String.Format("Local_{0}", ConnectorSharedData.curConnection.TortenixCustomerNo)))

@@ -17,7 +17,7 @@ Public Class SMSLog
         Return New System.ServiceModel.EndpointAddress(DashboardCloudService.getEndpointAddress("SMSLog", "Dashboard"))
     End Function
     Public Function GetSMSLog(ByVal UserContactID As Guid, ByVal Fromdate As Date, ByVal Todate As Date) As List(Of ddSMSLog)
-        Dim UpdateContext As New UpdateContext(CurrenttblUser.UserID)
+        Dim UpdateContext As New UpdateContext(CurrenttblUser.UserID, "")
 
         Using logClient As New SMSLog(Me.ConnectionKey)
             Return logClient.GetSMSLog(UpdateContext, Fromdate, Todate)
@@ -49,7 +49,7 @@ Public Class SMSLog
             Logs.Add(tbllog)
         Next
 
-        Dim UpdateContext As New UpdateContext(CurrenttblUser.UserID)
+        Dim UpdateContext As New UpdateContext(CurrenttblUser.UserID, "")
 
         Using logClient As New SMSLog(Me.ConnectionKey)
             logClient.UpdateSMSLog(UpdateContext, Logs)

@@ -14,6 +14,7 @@ Public Class frmCall
     Private CurrentCallEventType As IPPhoneManager.CallEventTypeEnum
     Private CurrentRemoteCallEventType As IPPhoneManager.CallEventTypeEnum
     Private CallTimer As Timers.Timer
+    Private IPPhoneManager As IPPhoneManager
     Public Property CallInProgress As Boolean = False
 #End Region
 

@@ -597,7 +597,7 @@ Public Class frmEmail
                     ' Clipboard items and attachments passed to Display carry a Stream in Tag.
                     ' Items picked from a file carry only the path and are opened here.
                     If TypeOf ListItem.Tag Is Stream Then
-                        MailAttachment = New System.Net.Mail.Attachment(CType(ListItem.Tag, Stream), ListItem.Value)
+                        MailAttachment = New System.Net.Mail.Attachment(CType(ListItem.Tag, Stream), CStr(ListItem.Value))
                         ItemName = "Clipboard"
                     Else
                         ItemName = ListItem.Value
@@ -699,7 +699,7 @@ Public Class frmEmail
             Try
                 Dim MailAttachment As System.Net.Mail.Attachment
                 If TypeOf ListItem.Tag Is Stream Then
-                    MailAttachment = New System.Net.Mail.Attachment(CType(ListItem.Tag, Stream), ListItem.Value)
+                    MailAttachment = New System.Net.Mail.Attachment(CType(ListItem.Tag, Stream), CStr(ListItem.Value))
                     ItemName = "Clipboard"
                 Else
                     ItemName = ListItem.Value

@@ -141,4 +141,12 @@ Namespace Global.mshtml
         Function findText(<[In], MarshalAs(UnmanagedType.BStr)> [String] As String, <[In]()> Optional Count As Integer = 1073741823, <[In]()> Optional Flags As Integer = 0) As Boolean
     End Interface
 
+    ' mshtml.IHTMLDocument, the base of IHTMLDocument2
+    <ComImport()>
+    <Guid("626FC520-A41E-11CF-A731-00A0C9082637")>
+    <TypeIdentifier()>
+    Public Interface IHTMLDocument
+        <DispId(1001)>
+        ReadOnly Property Script As <MarshalAs(UnmanagedType.IDispatch)> Object
+    End Interface
 End Namespace

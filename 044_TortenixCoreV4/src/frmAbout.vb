@@ -11,7 +11,7 @@ Public Class frmAbout
     ''' <summary>
     ''' The set function key.
     ''' </summary>
-    Protected Overrides Sub SetFunctionKey()
+    Protected Friend Overrides Sub SetFunctionKey()
         Me.m_FunctionKey = "InsightAbout"
     End Sub
 

@@ -1,0 +1,71 @@
+Imports Tortenix.DataObject
+Imports Tortenix.DataObject.Models
+
+''' <summary>
+''' The state the V4 program shares while it runs: the connection to the customer's data, the
+''' signed-in user, the running product and plugin, the mail settings and the open forms. The
+''' dashboard sets these as it starts and signs in; the forms and helpers here read them.
+''' </summary>
+Public Module Common
+
+    ''' <summary>
+    ''' How a published document reaches its recipient. Starts at 1, so an unset value, 0, matches
+    ''' no member.
+    ''' </summary>
+    Public Enum PublishMethodEnum
+        Print = 1
+        Email = 2
+    End Enum
+
+    ''' <summary>
+    ''' The key every data service call passes, set from the current customer's connection key.
+    ''' </summary>
+    Public ConnectionKey As ConnectionContext
+
+    ''' <summary>
+    ''' The signed-in user, Nothing before sign-in and after sign-out.
+    ''' </summary>
+    Public CurrenttblUser As tblUser
+
+    ''' <summary>
+    ''' The running product (Ensemble, Quorum, Insight ...), Nothing until the start chooses one.
+    ''' </summary>
+    Public Product As IProduct
+
+    ''' <summary>
+    ''' The running product's plugin, which gives the communication and publish details.
+    ''' </summary>
+    Public PluginDefinition As IPluginDefinitionInterface
+
+    ''' <summary>
+    ''' The dashboard's own assembly, for classes that are created by name.
+    ''' </summary>
+    Public DashboardBaseAssembly As System.Reflection.Assembly
+
+    ''' <summary>
+    ''' The customer's configuration row, read once the connection is made.
+    ''' </summary>
+    Public curConfiguration As dtoConfiguration
+
+    ''' <summary>
+    ''' The mail settings, loaded by the first form that sends mail.
+    ''' </summary>
+    Public curSMTPSettings As SMTPSettings
+
+    ''' <summary>
+    ''' How often the user has opened each function, by function key.
+    ''' </summary>
+    Public FunctionLogEntries As Dictionary(Of String, Integer)
+
+    ''' <summary>
+    ''' Every form of the program that is open; each base form adds itself on Load and removes
+    ''' itself when it closes.
+    ''' </summary>
+    Public OpenForms As New List(Of Form)
+
+    ''' <summary>
+    ''' The one help window the program opens.
+    ''' </summary>
+    Public HelpViewerInstance As New Help
+
+End Module
