@@ -1,0 +1,440 @@
+' Stands in for the program's REST data server (the API service behind 024 BaseProxy, 054
+' TortenixBaseProxy and the 039/057 proxies), which can't be had. One generic handler serves every
+' model of 038: one table per model, made from the model's own GetCreateSQLite, in a SQLite file
+' of its own. The APIKey header chooses the database: the master key gives Master.db, a customer's
+' APIKey0 (looked up in the master database's tblCustomer) gives Customer<CustomerNo>.db; any
+' other key is refused. Replies are 014's envelopes, written with Newtonsoft's default settings
+' as BaseProxy reads them.
+Imports System.Globalization
+Imports System.IO
+Imports System.Net
+Imports System.Reflection
+Imports System.Text
+Imports System.Text.RegularExpressions
+Imports Microsoft.Data.Sqlite
+Imports Newtonsoft.Json
+Imports Tortenix.Xperios.Models
+
+Public Class DataServer
+    Implements IDisposable
+
+    ' Dates are kept as text in one fixed form, so that comparing the text compares the dates.
+    Private Const DateFormat As String = "yyyy-MM-dd HH:mm:ss.fff"
+    Private Shared ReadOnly ModelAssembly As Assembly = GetType(DatabaseCacheModel).Assembly
+    ' Checked in this order: a list route before the single one, which would also match it.
+    Private Shared ReadOnly Routes As Regex() = {
+        New Regex("^Get(?<m>\w+?)ToSync$"),
+        New Regex("^Get(?<m>\w+?)(Model)?List(By\w+)?$"),
+        New Regex("^Get(?<m>\w+?)(Model)?$"),
+        New Regex("^Update(?<m>\w+?)(Model)?List$"),
+        New Regex("^Update(?<m>\w+?)(Model)?$")}
+
+    Private ReadOnly Listener As New HttpListener
+    Private ReadOnly BasePath As String
+    Private ReadOnly DataFolder As String
+    Private ReadOnly MasterAPIKey As String
+    Private ReadOnly Gate As New Object
+    Private ReadOnly Tables As New Dictionary(Of String, ModelTable)(StringComparer.OrdinalIgnoreCase)
+
+    Private Class ModelTable
+        Public ModelType As Type
+        Public TableName As String
+        Public CreateSQL As List(Of String)
+        Public Columns As Dictionary(Of String, String)
+        Public Keys As New List(Of String)
+        Public Properties As New Dictionary(Of String, PropertyInfo)(StringComparer.OrdinalIgnoreCase)
+    End Class
+
+    Public Sub New(Prefix As String, DataFolder As String, MasterAPIKey As String)
+        If Not Prefix.EndsWith("/") Then Prefix &= "/"
+        Dim PrefixUri As New Uri(Prefix)
+        If Not PrefixUri.IsLoopback Then Throw New ArgumentException("The data server listens on this machine only (127.0.0.1): " & Prefix)
+        Listener.Prefixes.Add(Prefix)
+        BasePath = PrefixUri.AbsolutePath
+        Me.DataFolder = DataFolder
+        Me.MasterAPIKey = MasterAPIKey
+        Directory.CreateDirectory(DataFolder)
+    End Sub
+
+    Public Sub Start()
+        Listener.Start()
+        Task.Run(AddressOf AcceptLoopAsync)
+    End Sub
+
+    Private Async Function AcceptLoopAsync() As Task
+        While Listener.IsListening
+            Dim Context As HttpListenerContext
+            Try
+                Context = Await Listener.GetContextAsync()
+            Catch ex As Exception
+                Return
+            End Try
+            Task.Run(Sub() Serve(Context))
+        End While
+    End Function
+
+    Private Sub Serve(Context As HttpListenerContext)
+        Dim Status As Integer = 200
+        Dim Reply As Object
+        Try
+            Reply = Route(Context.Request, Status)
+        Catch ex As Exception
+            Dim Failed As New ServerReplyContext
+            Failed.SetFatalError("Data server", ex, Context.Request.Url.PathAndQuery)
+            Reply = Failed
+        End Try
+        Dim Body = If(Reply Is Nothing, New Byte() {}, Encoding.UTF8.GetBytes(JsonConvert.SerializeObject(Reply)))
+        Context.Response.StatusCode = Status
+        Context.Response.ContentType = "application/json; charset=utf-8"
+        Context.Response.ContentLength64 = Body.Length
+        Context.Response.OutputStream.Write(Body, 0, Body.Length)
+        Context.Response.Close()
+    End Sub
+
+    Private Function Route(Request As HttpListenerRequest, ByRef Status As Integer) As Object
+        Dim UrlPath = Request.Url.AbsolutePath
+        If UrlPath.StartsWith(BasePath, StringComparison.OrdinalIgnoreCase) Then UrlPath = UrlPath.Substring(BasePath.Length)
+        Dim Parts = UrlPath.Trim("/"c).Split("/"c)
+        If Parts.Length <> 2 Then Status = 404 : Return Nothing
+        Dim Controller = Parts(0), Action = Parts(1)
+        Dim Query = Request.QueryString
+        Dim Body As String = ""
+        If Request.HasEntityBody Then
+            Using Reader As New StreamReader(Request.InputStream, Encoding.UTF8)
+                Body = Reader.ReadToEnd()
+            End Using
+        End If
+
+        SyncLock Gate
+            Dim DatabaseFile = ResolveDatabase(Request.Headers("APIKey"))
+            If DatabaseFile Is Nothing Then
+                Status = 401
+                Return New With {Key .Message = "The APIKey names no database"}
+            End If
+            Using Db As New SqliteConnection("Data Source=" & DatabaseFile)
+                Db.Open()
+                Execute(Db, "CREATE TABLE IF NOT EXISTS tblSyncTables(TableName nvarchar(128) Not NULL Primary Key, VersionNo Int)")
+                Execute(Db, "CREATE TABLE IF NOT EXISTS tblDeleteLog(TableName text Not NULL, RecordID text Not NULL, DeletedDateTime datetime Not NULL)")
+
+                Select Case Controller.ToLowerInvariant & "/" & Action.ToLowerInvariant
+                    Case "connectionmanager/checkconnection"
+                        Return New ServerReplyContext
+                    Case "errorlog/writeerrorlog"
+                        Return WriteErrorLog(Db, JsonConvert.DeserializeObject(Of ErrorContext)(Body), Request.Headers("ZendevioID"))
+                    Case "synccachemanager/getcachechangedlist"
+                        Return GetCacheList(Db, ParseDate(Query("LastSyncDateTime")), String.Equals(Query("SharedOnly"), "True", StringComparison.OrdinalIgnoreCase))
+                    Case "synccachemanager/getcachefulltablelist"
+                        Return GetCacheList(Db, Date.MinValue, False)
+                End Select
+
+                For RouteNo = 0 To Routes.Length - 1
+                    Dim Match = Routes(RouteNo).Match(Action)
+                    If Not Match.Success Then Continue For
+                    Dim Table = GetModelTable(Match.Groups("m").Value)
+                    If Table Is Nothing Then Continue For
+                    EnsureTable(Db, Table)
+                    Select Case RouteNo
+                        Case 0
+                            Return GetToSync(Db, Table, Query)
+                        Case 1
+                            Return New ServerModelListReplyContext(Of IBaseModel) With {.ModelList = ReadModels(Db, Table, Query, "")}
+                        Case 2
+                            Return New ServerModelReplyContext(Of IBaseModel) With {.Model = ReadModels(Db, Table, Query, "").FirstOrDefault()}
+                        Case 3
+                            Dim ListType = GetType(List(Of )).MakeGenericType(Table.ModelType)
+                            Return UpdateModels(Db, Table, CType(JsonConvert.DeserializeObject(Body, ListType), IEnumerable).Cast(Of IBaseModel))
+                        Case 4
+                            Return UpdateModels(Db, Table, {CType(JsonConvert.DeserializeObject(Body, Table.ModelType), IBaseModel)})
+                    End Select
+                Next
+            End Using
+        End SyncLock
+        Status = 404
+        Return Nothing
+    End Function
+
+    Private Function ResolveDatabase(Key As String) As String
+        If String.IsNullOrEmpty(Key) Then Return Nothing
+        Dim MasterFile = Path.Combine(DataFolder, "Master.db")
+        If Key = MasterAPIKey Then Return MasterFile
+        Using Db As New SqliteConnection("Data Source=" & MasterFile)
+            Db.Open()
+            Using Cmd As New SqliteCommand("Select count(*) from sqlite_master where type = 'table' and name = 'tblCustomer'", Db)
+                If CLng(Cmd.ExecuteScalar()) = 0 Then Return Nothing
+            End Using
+            Using Cmd As New SqliteCommand("Select CustomerNo from tblCustomer where upper(APIKey0) = upper(@Key) and RecordDeleted = 0", Db)
+                Cmd.Parameters.AddWithValue("@Key", Key)
+                Dim CustomerNo = Cmd.ExecuteScalar()
+                If CustomerNo Is Nothing Then Return Nothing
+                Return Path.Combine(DataFolder, $"Customer{CustomerNo}.db")
+            End Using
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' The model type by name (as "AcademicYearTerm" gives AcademicYearTermModel), with its table
+    ''' as the model's GetCreateSQLite names it; Nothing when 038 holds no such model.
+    ''' </summary>
+    Private Function GetModelTable(Name As String) As ModelTable
+        Dim Table As ModelTable = Nothing
+        If Tables.TryGetValue(Name, Table) Then Return Table
+        Dim ModelType = ModelAssembly.GetType("Tortenix.Xperios.Models." & Name & "Model", False, True)
+        Dim Create = ModelType?.GetMethod("GetCreateSQLite", BindingFlags.Public Or BindingFlags.Static, Nothing, {GetType(Boolean)}, Nothing)
+        If Create Is Nothing OrElse Not GetType(IBaseModel).IsAssignableFrom(ModelType) Then Return Nothing
+        Table = New ModelTable With {.ModelType = ModelType, .CreateSQL = CType(Create.Invoke(Nothing, {False}), List(Of String))}
+        Table.TableName = Regex.Match(Table.CreateSQL(0), "CREATE\s+TABLE\s+\[?(\w+)", RegexOptions.IgnoreCase).Groups(1).Value
+        For Each Prop In ModelType.GetProperties(BindingFlags.Public Or BindingFlags.Instance)
+            If Prop.CanRead AndAlso Prop.CanWrite AndAlso Prop.GetIndexParameters().Length = 0 AndAlso Not Table.Properties.ContainsKey(Prop.Name) Then Table.Properties.Add(Prop.Name, Prop)
+        Next
+        Tables.Add(Name, Table)
+        Return Table
+    End Function
+
+    Private Sub EnsureTable(Db As SqliteConnection, Table As ModelTable)
+        Using Cmd As New SqliteCommand("Select count(*) from sqlite_master where type = 'table' and name = @Name", Db)
+            Cmd.Parameters.AddWithValue("@Name", Table.TableName)
+            If CLng(Cmd.ExecuteScalar()) = 0 Then
+                Using Tx = Db.BeginTransaction()
+                    For Each Statement In Table.CreateSQL
+                        Execute(Db, Statement, Tx)
+                    Next
+                    Tx.Commit()
+                End Using
+            End If
+        End Using
+        If Table.Columns IsNot Nothing Then Return
+        Table.Columns = New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
+        Using Cmd As New SqliteCommand($"PRAGMA table_info([{Table.TableName}])", Db), Reader = Cmd.ExecuteReader()
+            While Reader.Read()
+                Table.Columns.Add(Reader.GetString(1), Reader.GetString(1))
+                If Reader.GetInt64(5) > 0 Then Table.Keys.Add(Reader.GetString(1))
+            End While
+        End Using
+        If Table.Keys.Count = 0 Then Table.Keys.Add(Table.Columns.Values.First())
+    End Sub
+
+    ''' <summary>
+    ''' Rows whose columns equal the query's values (IncludeArchive, Offset and Take excepted, and
+    ''' IncludeArchive=False leaving archived rows out); Condition adds a where clause of its own.
+    ''' </summary>
+    Private Function ReadModels(Db As SqliteConnection, Table As ModelTable, Query As Specialized.NameValueCollection, Condition As String, Optional Order As String = "rowid") As List(Of IBaseModel)
+        Dim Sql As New StringBuilder($"Select * from [{Table.TableName}] where RecordDeleted = 0 {Condition}")
+        Using Cmd As New SqliteCommand("", Db)
+            For Each Name As String In Query.AllKeys
+                If Name Is Nothing Then Continue For
+                ' The sync call's own parameters are no column filters.
+                If Condition.Contains("@Since") AndAlso {"lastsyncdatetime", "customerid", "owner", "syncsplitmode"}.Contains(Name.ToLowerInvariant) Then Continue For
+                Select Case Name.ToLowerInvariant
+                    Case "includearchive"
+                        If Not Boolean.Parse(Query(Name)) AndAlso Table.Columns.ContainsKey("Archive") Then Sql.Append(" and Archive = 0")
+                    Case "offset", "take"
+                    Case Else
+                        If Not Table.Columns.ContainsKey(Name) Then Throw New ArgumentException($"{Table.TableName} has no column {Name}")
+                        Dim Column = Table.Columns(Name)
+                        Dim ParamName = "@p" & Cmd.Parameters.Count
+                        Sql.Append($" and [{Column}] = {ParamName}")
+                        Cmd.Parameters.AddWithValue(ParamName, ToDb(FromText(Query(Name).Trim(), ColumnType(Table, Column))))
+                End Select
+            Next
+            If Condition.Contains("@Since") Then Cmd.Parameters.AddWithValue("@Since", ToDb(ParseDate(Query("LastSyncDateTime"))))
+            Sql.Append(" order by " & Order)
+            If Query("Take") IsNot Nothing Then
+                Sql.Append(" limit @Take offset @Offset")
+                Cmd.Parameters.AddWithValue("@Take", Integer.Parse(Query("Take")))
+                Cmd.Parameters.AddWithValue("@Offset", Integer.Parse(If(Query("Offset"), "0")))
+            End If
+            Cmd.CommandText = Sql.ToString()
+            Dim Models As New List(Of IBaseModel)
+            Using Reader = Cmd.ExecuteReader()
+                While Reader.Read()
+                    Dim Model = CType(Activator.CreateInstance(Table.ModelType), IBaseModel)
+                    For i = 0 To Reader.FieldCount - 1
+                        Dim Prop As PropertyInfo = Nothing
+                        If Table.Properties.TryGetValue(Reader.GetName(i), Prop) Then Prop.SetValue(Model, FromDb(Reader.GetValue(i), Prop.PropertyType))
+                    Next
+                    Model.SetInitialState()
+                    Models.Add(Model)
+                End While
+            End Using
+            Return Models
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' Rows changed since LastSyncDateTime, a page of them by Offset and Take, with the count of
+    ''' all of them in TotalLKRecords.
+    ''' </summary>
+    Private Function GetToSync(Db As SqliteConnection, Table As ModelTable, Query As Specialized.NameValueCollection) As Object
+        Dim Total As Long
+        Using Cmd As New SqliteCommand($"Select count(*) from [{Table.TableName}] where RecordDeleted = 0 and LastSyncDateTime > @Since", Db)
+            Cmd.Parameters.AddWithValue("@Since", ToDb(ParseDate(Query("LastSyncDateTime"))))
+            Total = CLng(Cmd.ExecuteScalar())
+        End Using
+        Dim Models = ReadModels(Db, Table, Query, "and LastSyncDateTime > @Since", "LastSyncDateTime, rowid")
+        ' ServerLKModelListReplyContext's own members carry no DataMember, so under its base's
+        ' DataContract Newtonsoft would leave them out: the envelope is written member by member.
+        Dim Reply As New ServerReplyContext
+        Return New Dictionary(Of String, Object) From {
+            {"Success", Reply.Success}, {"ErrorContext", Reply.ErrorContext}, {"ResultInformation", Reply.ResultInformation},
+            {"InternetConnection", Reply.InternetConnection}, {"Abort", Reply.Abort},
+            {"ModelList", Models}, {"TotalLKRecords", CInt(Total)}, {"LastSyncDateTime", Date.Now}}
+    End Function
+
+    ''' <summary>
+    ''' Acts on each model's ObjectState (Added inserts, Modified updates, Deleted deletes and logs
+    ''' the delete for the cache list) in one transaction; every written row is stamped now.
+    ''' </summary>
+    Private Function UpdateModels(Db As SqliteConnection, Table As ModelTable, Models As IEnumerable(Of IBaseModel)) As ServerReplyContext
+        Dim Stamp = Date.Now
+        Using Tx = Db.BeginTransaction()
+            For Each Model In Models
+                Dim State = Model.ObjectState
+                If State = DataEnums.ObjectStateEnum.Unchanged Then Continue For
+                Using Cmd As New SqliteCommand("", Db, Tx)
+                    Dim KeyWhere = String.Join(" and ", Table.Keys.Select(Function(k) $"[{k}] = @{k}"))
+                    For Each Column In Table.Columns.Values
+                        Dim Value As Object
+                        Dim Prop As PropertyInfo = Nothing
+                        Select Case Column.ToLowerInvariant
+                            Case "recorddeleted" : Value = False
+                            Case "modifieddatetime", "lastsyncdatetime" : Value = Stamp
+                            Case Else : Value = If(Table.Properties.TryGetValue(Column, Prop), Prop.GetValue(Model), Nothing)
+                        End Select
+                        Cmd.Parameters.AddWithValue("@" & Column, ToDb(Value))
+                    Next
+                    Select Case State
+                        Case DataEnums.ObjectStateEnum.Added
+                            Cmd.CommandText = $"Insert into [{Table.TableName}] ({String.Join(",", Table.Columns.Values.Select(Function(c) $"[{c}]"))}) values ({String.Join(",", Table.Columns.Values.Select(Function(c) "@" & c))})"
+                        Case DataEnums.ObjectStateEnum.Modified
+                            Cmd.CommandText = $"Update [{Table.TableName}] set {String.Join(",", Table.Columns.Values.Where(Function(c) Not Table.Keys.Contains(c)).Select(Function(c) $"[{c}] = @{c}"))} where {KeyWhere}"
+                        Case DataEnums.ObjectStateEnum.Deleted
+                            Cmd.CommandText = $"Delete from [{Table.TableName}] where {KeyWhere}"
+                    End Select
+                    If Cmd.ExecuteNonQuery() = 0 AndAlso State <> DataEnums.ObjectStateEnum.Added Then
+                        Throw New InvalidOperationException($"No row of {Table.TableName} has the key {Cmd.Parameters("@" & Table.Keys(0)).Value}")
+                    End If
+                    Dim Key = Cmd.Parameters("@" & Table.Keys(0)).Value
+                    If State = DataEnums.ObjectStateEnum.Deleted Then
+                        Using LogCmd As New SqliteCommand("Insert into tblDeleteLog (TableName, RecordID, DeletedDateTime) values (@TableName, @RecordID, @Stamp)", Db, Tx)
+                            LogCmd.Parameters.AddWithValue("@TableName", Table.TableName)
+                            LogCmd.Parameters.AddWithValue("@RecordID", Key)
+                            LogCmd.Parameters.AddWithValue("@Stamp", ToDb(Stamp))
+                            LogCmd.ExecuteNonQuery()
+                        End Using
+                    End If
+                End Using
+            Next
+            Tx.Commit()
+        End Using
+        Return New ServerReplyContext
+    End Function
+
+    ''' <summary>
+    ''' The tables of this database changed since Since (each with its last change), and the rows
+    ''' deleted since then. Shared data is the master database's, read with SharedOnly.
+    ''' </summary>
+    Private Function GetCacheList(Db As SqliteConnection, Since As Date, SharedOnly As Boolean) As ServerObjectReplyContext(Of DatabaseCacheModel)
+        Dim Cache As New DatabaseCacheModel With {.LastSyncDateTime = Date.Now}
+        Dim Names As New List(Of String)
+        Using Cmd As New SqliteCommand("Select name from sqlite_master where type = 'table' and name in (Select TableName from tblSyncTables) order by name", Db), Reader = Cmd.ExecuteReader()
+            While Reader.Read()
+                Names.Add(Reader.GetString(0))
+            End While
+        End Using
+        For Each Name In Names
+            Using Cmd As New SqliteCommand($"Select max(LastSyncDateTime) from [{Name}] where LastSyncDateTime > @Since", Db)
+                Cmd.Parameters.AddWithValue("@Since", ToDb(Since))
+                Dim LastChanged = Cmd.ExecuteScalar()
+                If LastChanged IsNot DBNull.Value OrElse Since = Date.MinValue Then
+                    Cache.CacheList.Add(New DatabaseCacheModel.CacheListItem With {
+                        .TableName = ModelName(Name), .LastChanged = CDate(FromDb(LastChanged, GetType(Date))),
+                        .SharedTable = SharedOnly, .UseMasterDatabase = SharedOnly})
+                End If
+            End Using
+        Next
+        Using Cmd As New SqliteCommand("Select TableName, RecordID from tblDeleteLog where DeletedDateTime > @Since", Db)
+            Cmd.Parameters.AddWithValue("@Since", ToDb(Since))
+            Using Reader = Cmd.ExecuteReader()
+                While Reader.Read()
+                    Dim RecordID As Guid
+                    If Guid.TryParse(Reader.GetString(1), RecordID) Then
+                        Cache.DeleteList.Add(New DatabaseCacheModel.CacheDelete With {
+                            .TableName = ModelName(Reader.GetString(0)), .RecordID = RecordID,
+                            .SharedTable = SharedOnly, .UseMasterDatabase = SharedOnly})
+                    End If
+                End While
+            End Using
+        End Using
+        Return New ServerObjectReplyContext(Of DatabaseCacheModel) With {.ReplyObject = Cache}
+    End Function
+
+    ''' <summary>
+    ''' The error is kept as an ErrorLogModel row of this database.
+    ''' </summary>
+    Private Function WriteErrorLog(Db As SqliteConnection, Err As ErrorContext, ZendevioID As String) As ServerReplyContext
+        Dim Table = GetModelTable("ErrorLog")
+        EnsureTable(Db, Table)
+        Dim Log As New ErrorLogModel With {
+            .ErrorLogDsc = If(Err.Title, ""), .Message = If(Err.Message, ""), .StaceTrace = If(Err.StackTrace, ""),
+            .MethodName = If(Err.MethodName, ""), .AdditionalInformation = If(Err.AdditionalInformation, ""),
+            .DateTimeStamp = Date.Now, .ZendevioID = If(String.IsNullOrEmpty(ZendevioID), CType(Nothing, Guid?), Guid.Parse(ZendevioID))}
+        Return UpdateModels(Db, Table, {Log})
+    End Function
+
+#Region "Values"
+
+    Private Shared Function ModelName(TableName As String) As String
+        Return If(TableName.StartsWith("tbl"), TableName.Substring(3), TableName)
+    End Function
+
+    Private Shared Function ColumnType(Table As ModelTable, Column As String) As Type
+        Dim Prop As PropertyInfo = Nothing
+        Return If(Table.Properties.TryGetValue(Column, Prop), Prop.PropertyType, GetType(String))
+    End Function
+
+    Private Shared Function ParseDate(Text As String) As Date
+        Return If(String.IsNullOrEmpty(Text), Date.MinValue, Date.Parse(Text.Trim(), CultureInfo.InvariantCulture))
+    End Function
+
+    Private Shared Sub Execute(Db As SqliteConnection, Sql As String, Optional Tx As SqliteTransaction = Nothing)
+        Using Cmd As New SqliteCommand(Sql, Db, Tx)
+            Cmd.ExecuteNonQuery()
+        End Using
+    End Sub
+
+    Private Shared Function ToDb(Value As Object) As Object
+        If Value Is Nothing Then Return DBNull.Value
+        If TypeOf Value Is Guid Then Return Value.ToString()
+        If TypeOf Value Is Date Then Return CDate(Value).ToString(DateFormat, CultureInfo.InvariantCulture)
+        If TypeOf Value Is Boolean Then Return If(CBool(Value), 1, 0)
+        If Value.GetType().IsEnum Then Return Convert.ToInt64(Value)
+        Return Value
+    End Function
+
+    Private Shared Function FromText(Text As String, Type As Type) As Object
+        Dim T = If(Nullable.GetUnderlyingType(Type), Type)
+        If T Is GetType(Guid) Then Return Guid.Parse(Text)
+        If T Is GetType(Date) Then Return Date.Parse(Text, CultureInfo.InvariantCulture)
+        If T Is GetType(Boolean) Then Return Text = "1" OrElse Text.Equals("True", StringComparison.OrdinalIgnoreCase)
+        If T.IsEnum Then Return [Enum].Parse(T, Text, True)
+        Return Convert.ChangeType(Text, T, CultureInfo.InvariantCulture)
+    End Function
+
+    Private Shared Function FromDb(Value As Object, Type As Type) As Object
+        If Value Is Nothing OrElse Value Is DBNull.Value Then Return Nothing
+        Dim T = If(Nullable.GetUnderlyingType(Type), Type)
+        If T Is GetType(Byte()) OrElse T Is GetType(Object) Then Return Value
+        If TypeOf Value Is String AndAlso T IsNot GetType(String) Then Return FromText(CStr(Value), T)
+        If T Is GetType(Boolean) Then Return Convert.ToInt64(Value) <> 0
+        If T.IsEnum Then Return [Enum].ToObject(T, Convert.ToInt64(Value))
+        Return Convert.ChangeType(Value, T, CultureInfo.InvariantCulture)
+    End Function
+
+#End Region
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If Listener.IsListening Then Listener.Stop()
+        Listener.Close()
+    End Sub
+
+End Class

@@ -1,0 +1,141 @@
+Imports System.IO
+Imports System.Net
+Imports System.Net.Http
+Imports System.Net.Sockets
+Imports Tortenix.Xperios.Core
+Imports Tortenix.Xperios.DataProxy
+Imports Tortenix.Xperios.Models
+Imports StandIn = DataServer
+Imports Xunit
+
+' The program's proxies (024's BaseProxy through 054, and 039's) against the data server's
+' stand-in (stubs/DataServer), started in process on a free 127.0.0.1 port with its own database
+' folder. BaseProxy.WorkOffline is shared with the local cache tests, hence their collection.
+<Collection("LocalDatabase")>
+Public Class DataServerTests
+    Implements IDisposable
+
+    Private Const MasterKey As String = "YOUR-MASTER-API-KEY"
+    Private ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "tortenix-dataserver-" & Guid.NewGuid.ToString("N"))
+    Private ReadOnly Server As StandIn.DataServer
+    Private ReadOnly Client As HttpClient
+
+    Public Sub New()
+        Dim Port As Integer
+        Dim Probe As New TcpListener(IPAddress.Loopback, 0)
+        Probe.Start()
+        Port = CType(Probe.LocalEndpoint, IPEndPoint).Port
+        Probe.Stop()
+        Server = New StandIn.DataServer($"http://127.0.0.1:{Port}/api/", Folder, MasterKey)
+        Server.Start()
+        ' A client that already has a BaseAddress keeps it, so the proxies go to the stand-in.
+        Client = New HttpClient With {.BaseAddress = New Uri($"http://127.0.0.1:{Port}/api/")}
+        Tortenix.Xperios.Shared.DataProxy.TortenixBaseProxy.SetWebAccessDefaults(Function() Task.FromResult(Client))
+        Tortenix.Xperios.DataProxy.TortenixBaseProxy.SetWebAccessDefaults(Function() Task.FromResult(Client))
+        Tortenix.Core.BaseProxy.WorkOffline = False
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Server.Dispose()
+        Client.Dispose()
+    End Sub
+
+    ' 054's base proxy, to reach 024's connection check.
+    Private Class ConnectionProxy
+        Inherits Tortenix.Xperios.Shared.DataProxy.TortenixBaseProxy
+        Public Function CheckAsync() As Task(Of ServerReplyContext)
+            Return CheckConnectionAsync()
+        End Function
+    End Class
+
+    Private Shared Function NewTerm(Year As Guid, Dsc As String) As AcademicYearTermModel
+        Return New AcademicYearTermModel With {.AcademicYear = Year, .AcademicYearTermDsc = Dsc, .TermNo = 1,
+            .FromDate = New Date(2024, 9, 2), .ToDate = New Date(2024, 12, 20), .DefaultFirstSession = New Date(2024, 9, 9),
+            .DefaultSessions = 12, .BreakFromDate = New Date(2024, 10, 28)}
+    End Function
+
+    <Fact>
+    Public Async Function CheckConnectionReachesTheServerWithTheMasterKeyOnly() As Task
+        Using Proxy As New ConnectionProxy With {.UseMasterDatabase = True}
+            Dim Reply = Await Proxy.CheckAsync()
+            Assert.True(Reply.Success, Reply.ErrorContext?.Message)
+            Assert.True(Tortenix.Core.BaseProxy.LiveConnection)
+        End Using
+        Using Proxy As New ConnectionProxy With {.APIKey = Guid.NewGuid.ToString}
+            Dim Reply = Await Proxy.CheckAsync()
+            Assert.False(Reply.Success)
+            Assert.Contains("401", Reply.ErrorContext.Message)
+        End Using
+    End Function
+
+    <Fact>
+    Public Async Function RecordSavedChangedAndReadBackThroughItsProxy() As Task
+        Dim Year = Guid.NewGuid
+        Using Proxy As New AcademicYearTermProxy(True)
+            Dim Term = NewTerm(Year, "Autumn")
+            Dim Saved = Await Proxy.UpdateAcademicYearTermModelAsync(Term)
+            Assert.True(Saved.Success, Saved.ErrorContext?.Message)
+
+            Dim Read = Await Proxy.GetAcademicYearTermModelAsync(Term.AcademicYearTerm)
+            Assert.True(Read.Success, Read.ErrorContext?.Message)
+            Assert.Equal("Autumn", Read.Model.AcademicYearTermDsc)
+            Assert.Equal(New Date(2024, 10, 28), Read.Model.BreakFromDate.Value)
+            Assert.Null(Read.Model.BreakToDate)
+
+            Term.AcademicYearTermDsc = "Autumn term"
+            Term.MarkAsModified()
+            Saved = Await Proxy.UpdateAcademicYearTermModelAsync(Term)
+            Assert.True(Saved.Success, Saved.ErrorContext?.Message)
+            Read = Await Proxy.GetAcademicYearTermModelAsync(Term.AcademicYearTerm)
+            Assert.Equal("Autumn term", Read.Model.AcademicYearTermDsc)
+
+            ' The By-route filters on its column: another year's term is not listed.
+            Assert.True((Await Proxy.UpdateAcademicYearTermModelAsync(NewTerm(Guid.NewGuid, "Other"))).Success)
+            Dim ByYear = Await Proxy.GetAcademicYearTermModelListByAcademicYearAsync(Year)
+            Assert.Equal({"Autumn term"}, ByYear.ModelList.Select(Function(m) m.AcademicYearTermDsc).ToArray())
+        End Using
+    End Function
+
+    <Fact>
+    Public Async Function ChangedRowsComeInToSyncAndDeletesInTheCacheList() As Task
+        Using Proxy As New AcademicYearTermProxy(True)
+            Dim Before = Date.Now.AddSeconds(-1)
+            Dim Terms = {NewTerm(Guid.NewGuid, "Spring"), NewTerm(Guid.NewGuid, "Summer")}.ToList()
+            Assert.True((Await Proxy.UpdateAcademicYearTermModelListAsync(Terms)).Success)
+
+            Dim Sync = Await Proxy.GetAcademicYearTermToSyncAsync(Before, 0, 1, Guid.Empty, Guid.Empty, DataEnums.SyncSplitModeEnum.Full)
+            Assert.True(Sync.Success, Sync.ErrorContext?.Message)
+            Assert.Equal(2, Sync.TotalLKRecords)
+            Assert.Equal("Spring", Assert.Single(Sync.ModelList).AcademicYearTermDsc)
+
+            Terms(1).MarkAsDeleted()
+            Assert.True((Await Proxy.UpdateAcademicYearTermModelListAsync(Terms)).Success)
+            Using CacheProxy As New Tortenix.Xperios.Shared.DataProxy.SyncCacheManagerProxy With {.UseMasterDatabase = True}
+                Dim Cache = Await CacheProxy.GetCacheChangedListAsync(Before, False)
+                Assert.True(Cache.Success, Cache.ErrorContext?.Message)
+                Assert.Contains(Cache.ReplyObject.CacheList, Function(c) c.TableName = "AcademicYearTerm")
+                Assert.Equal(Terms(1).AcademicYearTerm, Assert.Single(Cache.ReplyObject.DeleteList).RecordID)
+            End Using
+        End Using
+    End Function
+
+    <Fact>
+    Public Async Function CustomerKeyChoosesTheCustomerDatabase() As Task
+        Dim Customer As New CustomerModel With {.CustomerNo = 200555, .APIKey0 = Guid.NewGuid}
+        Using Master As New CustomerProxy(True)
+            Dim Saved = Await Master.UpdateCustomerModelAsync(Customer)
+            Assert.True(Saved.Success, Saved.ErrorContext?.Message)
+        End Using
+        Dim Term = NewTerm(Guid.NewGuid, "Customer term")
+        Using Proxy As New AcademicYearTermProxy(Customer.APIKey0.ToString.ToUpper)
+            Assert.True((Await Proxy.UpdateAcademicYearTermModelAsync(Term)).Success)
+            Assert.Equal("Customer term", (Await Proxy.GetAcademicYearTermModelAsync(Term.AcademicYearTerm)).Model.AcademicYearTermDsc)
+        End Using
+        Using Proxy As New AcademicYearTermProxy(True)
+            Dim Read = Await Proxy.GetAcademicYearTermModelAsync(Term.AcademicYearTerm)
+            Assert.True(Read.Success, Read.ErrorContext?.Message)
+            Assert.Null(Read.Model)
+        End Using
+    End Function
+
+End Class
