@@ -6,26 +6,12 @@ Partial Public Class BaseViewModel
     Public Shared Function CreateView(ViewName As String, DataContext As Object) As Object
         Return DirectCast(Bootstrapper.Resolve(GetType(IViewLoader)), IViewLoader).GetView(ViewName, DataContext)
     End Function
-    Public Shared Sub DisplayErrorMessage(Title As String, msg As String)
-        Bootstrapper.PlatformHelper.DisplayErrorMessage(Title, msg)
-    End Sub
-
     ''' <summary>
-    ''' The full context is shown only when there is exception text or the error is fatal. Logging
-    ''' happens only for fatal errors, and only when an action is supplied. Otherwise just Message
-    ''' is shown. A Nothing ErrorContext throws.
+    ''' Text by key from the core language strings, or Fallback where they hold no such key.
     ''' </summary>
-    Public Shared Sub DisplayErrorMessage(Title As String, ErrorContext As IErrorContext, Optional LogErrorAction As Action(Of IErrorContext) = Nothing)
-        If ErrorContext.ExceptionString <> "" OrElse ErrorContext.IsFatal Then
-            Bootstrapper.PlatformHelper.DisplayErrorMessage(Title, ErrorContext)
-            If ErrorContext.IsFatal AndAlso LogErrorAction IsNot Nothing Then LogErrorAction(ErrorContext)
-        Else
-            Bootstrapper.PlatformHelper.DisplayErrorMessage(Title, ErrorContext.Message)
-        End If
-    End Sub
-    Public Shared Sub DisplayErrorMessage(Title As String, ex As Exception)
-        Bootstrapper.PlatformHelper.DisplayErrorMessage(Title, ex)
-    End Sub
+    Public Shared Function GetTextString(Key As String, Fallback As String) As String
+        Return TortenixLanguage.GetLanguageString(Key, Fallback)
+    End Function
 
     Public Shared Sub DisplayMessage(Title As String, Message As String)
         Bootstrapper.PlatformHelper.DisplayMessage(Title, Message)

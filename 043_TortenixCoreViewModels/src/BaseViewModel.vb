@@ -37,7 +37,7 @@ Partial Public Class BaseViewModel
             Return False
         End If
     End Function
-    Public Sub RaisePropertyChanged(PropertyName As String) Implements IBaseViewModel.RaisePropertyChanged
+    Public Sub RaisePropertyChanged(<System.Runtime.CompilerServices.CallerMemberName> Optional PropertyName As String = "") Implements IBaseViewModel.RaisePropertyChanged
         RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(PropertyName))
     End Sub
 
@@ -93,7 +93,7 @@ Partial Public Class BaseViewModel
     ''' separator or the end. Example: [A shown, S1, B hidden, S2, C shown] hides S1 and shows S2.
     ''' Items before the first separator affect nothing.
     ''' </summary>
-    Public Overridable Sub HideToolBarSeparators(ToolBarItems As List(Of ToolBarItem))
+    Public Overridable Sub HideToolBarSeparators(ToolBarItems As IEnumerable(Of ToolBarItem))
         Dim LastSeparator As ToolBarItem = Nothing
         Dim ShowSeparator As Boolean = False
         For Each item In ToolBarItems

@@ -13,6 +13,10 @@ Public MustInherit Class Bootstrapper
     WPF
     UWP
     Xamarin
+    ' The WPF bootstrappers name their kind: the core line-of-business shell (026) and the
+    ' Xperios shell (030).
+    LOB
+    Sharepoint
   End Enum
 
   Public Delegate Sub BootStrapperPropertyChangedEventHandler(sender As Object, e As BootstrapperPropertyChangedEventArgs)
@@ -20,6 +24,13 @@ Public MustInherit Class Bootstrapper
   Public Shared Event BootStrapperPropertyChanged As BootStrapperPropertyChangedEventHandler
 
   Public Shared Property InNoAdminMode As Boolean = False
+
+  Public Shared Property InSupportMode As Boolean = False
+
+  ''' <summary>
+  ''' Multi-screen option; DatabaseManagerViewModel stores it as -1 (on) or 0 (None).
+  ''' </summary>
+  Public Shared Property MultiScreen As MultiSceenOptions = MultiSceenOptions.None
 
   Private Shared m_InShowIDsMode As Boolean = False
   Public Shared Property InShowIDsMode As Boolean
@@ -191,3 +202,7 @@ Public MustInherit Class Bootstrapper
 #End Region
 
 End Class
+
+Public Enum MultiSceenOptions
+  None = 0
+End Enum

@@ -46,7 +46,7 @@ Public Class CollectionDisplayContainerViewModel
         End Set
     End Property
 
-    Public ReadOnly Property RecordCardViewModel As IRecordCardBaseViewModel
+    Public ReadOnly Property RecordCardViewModel As IRecordCardBaseViewModel Implements IContainerViewModel.RecordCardViewModel
         Get
             ' Only panel 0 counts as the record card; any other view model there gives Nothing.
             If DisplayPanelCollectionViewModel.PanelCnt = 0 Then
@@ -126,5 +126,139 @@ Public Class CollectionDisplayContainerViewModel
         Return True
     End Function
 
+    ''' <summary>
+    ''' The task list this container shows, when it shows one.
+    ''' </summary>
+    Public Property TaskViewModelCollection As ITaskViewModelCollection Implements IContainerViewModel.TaskViewModelCollection
+
+    ''' <summary>
+    ''' The primary panel of the panel collection, Nothing while it holds none. Setting it
+    ''' replaces the panel set with the panel given.
+    ''' </summary>
+    Public Property MainDisplayPanel As IDisplayPanelViewModel Implements IContainerViewModel.MainDisplayPanel
+        Get
+            If DisplayPanelCollectionViewModel Is Nothing OrElse DisplayPanelCollectionViewModel.PanelCnt = 0 Then Return Nothing
+            Return DisplayPanelCollectionViewModel.PrimaryPanel
+        End Get
+        Set(value As IDisplayPanelViewModel)
+            If DisplayPanelCollectionViewModel Is Nothing Then DisplayPanelCollectionViewModel = New DisplayPanelCollectionViewModel
+            DisplayPanelCollectionViewModel.Clear()
+            If value IsNot Nothing Then DisplayPanelCollectionViewModel.AddPanel(CType(value, DisplayPanelViewModel))
+            RaisePropertyChanged()
+            RaisePropertyChanged(NameOf(ChildViewModel))
+        End Set
+    End Property
+
+    Public ReadOnly Property ChildViewModel As IUpdateableViewModel Implements IContainerViewModel.ChildViewModel
+        Get
+            Return MainDisplayPanel?.ViewModel
+        End Get
+    End Property
+
+    Private m_FlyinPanel As IDisplayPanelViewModel
+    Public Property FlyinPanel As IDisplayPanelViewModel Implements IContainerViewModel.FlyinPanel
+        Get
+            Return m_FlyinPanel
+        End Get
+        Set(value As IDisplayPanelViewModel)
+            If ChangePropertyValue(m_FlyinPanel, value) Then
+                RaisePropertyChanged()
+            End If
+        End Set
+    End Property
+
+    Private m_FlyinPanelShow As Boolean
+    ''' <summary>
+    ''' While the fly-in shows, the list behind it is dimmed to 0.25 opacity; it is restored to 1
+    ''' when the fly-in hides. The lookup collection is used in preference to the task collection.
+    ''' </summary>
+    Public Property FlyinPanelShow As Boolean Implements IContainerViewModel.FlyinPanelShow
+        Get
+            Return m_FlyinPanelShow
+        End Get
+        Set(value As Boolean)
+            If ChangePropertyValue(m_FlyinPanelShow, value) Then
+                RaisePropertyChanged()
+                If LKViewModelCollection IsNot Nothing Then
+                    LKViewModelCollection.LookupOpacity = If(value, 0.25D, 1D)
+                ElseIf TaskViewModelCollection IsNot Nothing Then
+                    TaskViewModelCollection.Opacity = If(value, 0.25D, 1D)
+                End If
+            End If
+        End Set
+    End Property
+
+    Private m_IsPopout As Boolean
+    Public Property IsPopout As Boolean Implements IContainerViewModel.IsPopout
+        Get
+            Return m_IsPopout
+        End Get
+        Set(value As Boolean)
+            If ChangePropertyValue(m_IsPopout, value) Then
+                RaisePropertyChanged()
+            End If
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' The fly-in goes first; then each panel's details are cleared while its view model is still
+    ''' attached, and its session ends before the view model is dropped. The panels stay in place.
+    ''' </summary>
+    Public Sub Clear() Implements IContainerViewModel.Clear
+        FlyinPanel = Nothing
+        FlyinPanelShow = False
+        If DisplayPanelCollectionViewModel Is Nothing Then Return
+        For Each p As DisplayPanelViewModel In DisplayPanelCollectionViewModel.Panels
+            If p.ViewModel IsNot Nothing Then p.ViewModel.ClearDetails()
+            p.EndSession()
+            p.ViewModel = Nothing
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Moves the fly-in panel into a new top-level container. This container loses its fly-in but
+    ''' keeps its panels.
+    ''' </summary>
+    Public Sub PopoutFlyout() Implements IContainerViewModel.PopoutFlyout
+        Dim NewContainerViewModel As New CollectionDisplayContainerViewModel With {
+            .MainDisplayPanel = FlyinPanel,
+            .IsPopout = True
+        }
+
+        FlyinPanelShow = False
+        FlyinPanel = Nothing
+
+        ' The moved view model now opens and closes through its new container.
+        NewContainerViewModel.ChildViewModel.SetDisplayContainerViewModel(NewContainerViewModel)
+
+        CType(Bootstrapper.Resolve(GetType(IViewLoader)), IViewLoader).PopoutWindow(NewContainerViewModel)
+        NewContainerViewModel.ChildViewModel.ToolbarCoordinator.RefreshToolbarOnce()
+    End Sub
+
+    ''' <summary>
+    ''' Moves everything shown here, the panels with their sessions and the fly-in, into a new
+    ''' popout window; this container is left with an empty panel set.
+    ''' </summary>
+    Public Function PopoutViewAsync(MenuItem As MenuItem) As Task Implements IContainerViewModel.PopoutViewAsync
+        Dim NewContainerViewModel As New CollectionDisplayContainerViewModel With {
+            .MenuItem = MenuItem,
+            .LKViewModelCollection = LKViewModelCollection,
+            .DisplayPanelCollectionViewModel = DisplayPanelCollectionViewModel,
+            .FlyinPanel = FlyinPanel,
+            .IsPopout = True
+        }
+
+        FlyinPanelShow = False
+        FlyinPanel = Nothing
+        DisplayPanelCollectionViewModel = New DisplayPanelCollectionViewModel
+
+        For Each p As DisplayPanelViewModel In NewContainerViewModel.DisplayPanelCollectionViewModel.Panels
+            If p.ViewModel IsNot Nothing Then p.ViewModel.SetDisplayContainerViewModel(NewContainerViewModel)
+        Next
+
+        CType(Bootstrapper.Resolve(GetType(IViewLoader)), IViewLoader).PopoutWindow(NewContainerViewModel)
+        NewContainerViewModel.ChildViewModel?.ToolbarCoordinator.RefreshToolbarOnce()
+        Return Task.CompletedTask
+    End Function
 
 End Class

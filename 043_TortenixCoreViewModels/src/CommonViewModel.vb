@@ -141,7 +141,7 @@ Public Class CommonViewModel
 			Item.SetVisibility()
 			Item.SetTooltip()
 		Next
-		BaseViewModel.HideToolBarSeparators(ToolBarItems)
+		HideToolBarSeparators(ToolBarItems)
 	End Sub
 #End Region
 

@@ -9,7 +9,7 @@ Partial Public Interface IBaseViewModel
   ''' to be communicated to the View. This is implemented here to allow overrides where required by the VIewModel.
   ''' 
   ''' </summary>
-  Sub RaisePropertyChanged(ByVal PropertyName As String)
+  Sub RaisePropertyChanged(<System.Runtime.CompilerServices.CallerMemberName> Optional ByVal PropertyName As String = "")
 
   Property ViewModelID As Guid
 

@@ -18,5 +18,9 @@ Partial Public Interface IListBaseViewCollection
   Property ParentUpdateableViewModel As IUpdateableViewModel
   Property ParentViewModel As IUpdateableViewModel
   Property ParentContainerViewModel As IContainerViewModel
+  ''' <summary>
+  ''' Whether the item is among the selected items; list items read and set their IsSelected here.
+  ''' </summary>
+  Default Property IsSelected(Itm As IListItemBaseViewModel) As Boolean
 
 End Interface

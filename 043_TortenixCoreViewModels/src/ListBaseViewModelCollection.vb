@@ -436,6 +436,21 @@ Public Class ListBaseViewModelCollection(Of T As {Class, IListItemBaseViewModel}
             End If
         End Set
     End Property
+
+    ''' <summary>
+    ''' The view model whose update this list takes part in, and the container that shows it.
+    ''' </summary>
+    Public Property ParentUpdateableViewModel As IUpdateableViewModel Implements IListBaseViewCollection.ParentUpdateableViewModel
+    Public Property ParentContainerViewModel As IContainerViewModel Implements IListBaseViewCollection.ParentContainerViewModel
+
+    Private Property IListBaseViewCollection_ParentViewModel As IUpdateableViewModel Implements IListBaseViewCollection.ParentViewModel
+        Get
+            Return ParentViewModel
+        End Get
+        Set(value As IUpdateableViewModel)
+            ParentViewModel = value
+        End Set
+    End Property
     Private m_RefreshToolBarOnSelectionChanged As Boolean = True
     ''' <summary>
     ''' When true any change in selectd items wil;ll 
@@ -459,7 +474,7 @@ Public Class ListBaseViewModelCollection(Of T As {Class, IListItemBaseViewModel}
         End Set
     End Property
 
-    Public Property IsSelected(Itm As IListItemBaseViewModel) As Boolean
+    Default Public Property IsSelected(Itm As IListItemBaseViewModel) As Boolean Implements IListBaseViewCollection.IsSelected
         Get
             ' CType throws InvalidCastException when Itm is not a T.
             Return SelectedViewModelList IsNot Nothing AndAlso SelectedViewModelList.Contains(CType(Itm, T))
@@ -523,7 +538,7 @@ Public Class ListBaseViewModelCollection(Of T As {Class, IListItemBaseViewModel}
         ' while it is being enumerated.
         Dim ListItemsToRemove = New List(Of T)
         For Each ItemVm In VmList
-            If ItemVm.ObjectState = DataEnums.ObjectStateEnum.ObjDeleted Then
+            If ItemVm.ObjectState = DataEnums.ObjectStateEnum.Deleted Then
                 ListItemsToRemove.Add(ItemVm)
             End If
         Next
@@ -717,7 +732,7 @@ Public Class ListBaseViewModelCollection(Of T As {Class, IListItemBaseViewModel}
 
             ' Nothing entries and items marked deleted are left out; everything else in VmList
             ' is kept.
-            Return lvmList.Where(Function(x) Not x Is Nothing AndAlso x.ObjectState <> DataEnums.ObjectStateEnum.ObjDeleted)
+            Return lvmList.Where(Function(x) Not x Is Nothing AndAlso x.ObjectState <> DataEnums.ObjectStateEnum.Deleted)
 
         End If
 
@@ -1065,20 +1080,20 @@ Public Class ListBaseViewModelCollection(Of T As {Class, IListItemBaseViewModel}
     ''' items whose ItemLoadedAndNotDeleted is False. None, an empty list or any other value
     ''' leaves SelectedItem as Nothing, which clears the selection.
     ''' </summary>
-    Public Overridable Async Function SetCurrentListItemAsync(SetCurrent As Core.DataEnums.SetCurrentRecordEnum, Optional IncludedNotLoadedItems As Boolean = True) As Task
+    Public Overridable Async Function SetCurrentListItemAsync(SetCurrent As DataEnums.SetCurrentRecordEnum, Optional IncludedNotLoadedItems As Boolean = True) As Task
         Dim SelectedItem As T = Nothing
         If SetCurrent = DataEnums.SetCurrentRecordEnum.First AndAlso VmFilteredList IsNot Nothing Then
             If IncludedNotLoadedItems Then
-                SelectedItem = VmFilteredList.Where(Function(x) x.ObjectState <> DataEnums.ObjectStateEnum.ObjDeleted).FirstOrDefault
+                SelectedItem = VmFilteredList.Where(Function(x) x.ObjectState <> DataEnums.ObjectStateEnum.Deleted).FirstOrDefault
             Else
-                SelectedItem = VmFilteredList.Where(Function(x) x.ObjectState <> DataEnums.ObjectStateEnum.ObjDeleted AndAlso x.ItemLoadedAndNotDeleted).FirstOrDefault
+                SelectedItem = VmFilteredList.Where(Function(x) x.ObjectState <> DataEnums.ObjectStateEnum.Deleted AndAlso x.ItemLoadedAndNotDeleted).FirstOrDefault
             End If
 
         ElseIf SetCurrent = DataEnums.SetCurrentRecordEnum.Last AndAlso VmFilteredList IsNot Nothing Then
             If IncludedNotLoadedItems Then
-                SelectedItem = VmFilteredList.Where(Function(x) x.ObjectState <> DataEnums.ObjectStateEnum.ObjDeleted).LastOrDefault
+                SelectedItem = VmFilteredList.Where(Function(x) x.ObjectState <> DataEnums.ObjectStateEnum.Deleted).LastOrDefault
             Else
-                SelectedItem = VmFilteredList.Where(Function(x) x.ObjectState <> DataEnums.ObjectStateEnum.ObjDeleted AndAlso x.ItemLoadedAndNotDeleted).LastOrDefault
+                SelectedItem = VmFilteredList.Where(Function(x) x.ObjectState <> DataEnums.ObjectStateEnum.Deleted AndAlso x.ItemLoadedAndNotDeleted).LastOrDefault
             End If
 
         ElseIf SetCurrent = DataEnums.SetCurrentRecordEnum.None Then
@@ -1129,6 +1144,10 @@ Public Class ListBaseViewModelCollection(Of T As {Class, IListItemBaseViewModel}
 
     Public Overridable Async Function LoadLookupsAsync() As Task(Of Boolean)
         Return Await Task.FromResult(True)
+    End Function
+
+    Public Overrides Async Function InitialiseDataloadAsync() As Task(Of ServerReplyContext)
+        Return Await Task.FromResult(New ServerReplyContext)
     End Function
 
     ''' <summary>

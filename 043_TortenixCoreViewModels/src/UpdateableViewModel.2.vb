@@ -22,6 +22,12 @@ Partial Public MustInherit Class UpdateableViewModel
 
     Private _ignoreNextScrollChanged As Boolean = False
 
+    ''' <summary>
+    ''' Shows or hides the console's lookup panel; the console (013's ConsoleViewModel.SetLookupVisibility)
+    ''' is set here by the program that holds it.
+    ''' </summary>
+    Public Shared Property ConsoleLookupVisibilityAction As Action(Of Boolean)
+
 #Region " Modified Base "
 
     Private m_IsOverflowing As Boolean
@@ -39,7 +45,7 @@ Partial Public MustInherit Class UpdateableViewModel
                         ' first overflow change.
                         If Not _ignoreNextScrollChanged Then
                             _ignoreNextScrollChanged = True
-                            XperiosViewModel.ConsoleViewModel.SetLookupVisibility(Not value)
+                            ConsoleLookupVisibilityAction?.Invoke(Not value)
                         End If
 
                     End If
@@ -234,10 +240,10 @@ Partial Public MustInherit Class UpdateableViewModel
 
             Select Case Question("The undo will return the " & Me.ItemTypeDsc & " record to the previous state ", "Would you like to continue?", True)
 
-                Case DialogResult.Yes
+                Case 1
                     Me.Modified = False
                     Return True
-                Case DialogResult.No
+                Case 0
                     ' Do nothing
                     Return False
                 Case Else
@@ -296,7 +302,7 @@ Partial Public MustInherit Class UpdateableViewModel
     ''' follows before the next separator or the end. For example, [SepA, hidden, SepB, visible]
     ''' hides SepA and shows SepB. Items before the first separator are never affected.
     ''' </summary>
-    Public Overridable Sub HideToolBarSeparators()
+    Public Overridable Overloads Sub HideToolBarSeparators()
 
         Dim PreviousSeparatorToolBarItem As ToolBarItem = Nothing
         Dim SeparatorAction As Boolean = False

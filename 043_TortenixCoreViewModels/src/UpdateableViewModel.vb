@@ -589,15 +589,25 @@ Partial Public MustInherit Class UpdateableViewModel
   End Function
 
   ''' <summary>
-  ''' Requires ItemModelBase to be set. Returns True when the reply from MustUpdateAsync succeeds.
+  ''' Asks whether to save a modified screen: Cancel (-1) returns False, Yes (1) saves and returns
+  ''' whether the save succeeded, No carries on without saving. An unmodified screen returns True.
   ''' </summary>
   Public Overrides Async Function UpdateRequiredAsync() As Task(Of Boolean)
-    Dim UpdateReply As ServerReplyContext = Await ItemModelBase.MustUpdateAsync
-    If UpdateReply.Success Then
-      Return True
-    Else
-
+    If Not Modified Then Return True
+    Dim Response As Integer = Await QuestionAsync("Update Required to " & ItemTypeDsc, "Would you like to save changes?", True)
+    If Response = -1 Then Return False
+    If Response = 1 Then
+      Dim UpdateReply As ServerReplyContext = Await SaveDataAsync()
+      Return UpdateReply.Success
     End If
+    Return True
+  End Function
+
+  ''' <summary>
+  ''' Checks a screen before it is saved; the default lets every save go ahead.
+  ''' </summary>
+  Protected Overridable Function OKToSave() As ServerReplyContext
+    Return New ServerReplyContext
   End Function
 
 End Class
