@@ -48,6 +48,10 @@ Partial Public Class NativeCommand
         Return CommandPredicate.Invoke(parameter)
     End Function
 
+    Public Sub Execute(parameter As Object) Implements ICommand.Execute
+        CommandAction.Invoke(parameter)
+    End Sub
+
     Public Event CanExecuteChanged As EventHandler Implements ICommand.CanExecuteChanged
 End Class
 

@@ -61,6 +61,22 @@ Partial Public Class MouseAction
 
 #Region "IDisposable Support"
     Private disposedValue As Boolean
+
+    ''' <summary>
+    ''' Removes the low-level mouse hook once; the delegate is released only after the hook is gone.
+    ''' </summary>
+    Protected Overridable Sub Dispose(disposing As Boolean)
+        If Not disposedValue Then
+            If MouseHandle <> IntPtr.Zero Then
+                WindowsHookHelper.UnhookWindowsHookEx(MouseHandle)
+                MouseHandle = IntPtr.Zero
+            End If
+            If disposing Then
+                MouseDelegate = Nothing
+            End If
+            disposedValue = True
+        End If
+    End Sub
 #End Region
 
 
