@@ -39,7 +39,7 @@ Public Class ChartManager
         Next
 
         'Add the charts
-        For Each Chart In SupportedCharts.Values
+        For Each Chart As ChartDefinition In SupportedCharts.Values
 
             'Create the Chart Element
             Dim ChartImage As New GalleryToolItem(Chart.ChartKey)

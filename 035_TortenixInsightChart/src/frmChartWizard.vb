@@ -207,7 +207,7 @@ Public Class frmChartWizard
 
         ' User-defined presets are listed from this folder, which is created up front so the User
         ' Defined Presets option never reads a missing directory.
-        Dim UserPresetDir As New IO.DirectoryInfo(IO.Path.Combine(Tortenix.CoreV4.TortenixUserSettings.GetUserSettingsDirectory()(False), "ChartPresets"))
+        Dim UserPresetDir As New IO.DirectoryInfo(IO.Path.Combine(Tortenix.CoreV4.TortenixUserSettings.GetUserSettingsDirectory(), "ChartPresets"))
         If Not UserPresetDir.Exists Then UserPresetDir.Create()
         UserPresetLocation = UserPresetDir.FullName
     End Sub

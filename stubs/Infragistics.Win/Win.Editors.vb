@@ -330,4 +330,34 @@ Namespace Infragistics.Win.UltraWinEditors
         End Sub
     End Class
 
+    Public Enum TrackBarViewStyle
+        [Default] = 0
+        Standard
+        MicrosoftOffice2003
+        Office2007
+        VisualStudio2005
+    End Enum
+
+    ''' <summary>Track bar: Windows Forms' TrackBar with MinValue/MaxValue names.</summary>
+    Public Class UltraTrackBar
+        Inherits TrackBar
+        Public Property MaxValue As Integer
+            Get
+                Return Maximum
+            End Get
+            Set(ByVal value As Integer)
+                Maximum = value
+            End Set
+        End Property
+        Public Property MinValue As Integer
+            Get
+                Return Minimum
+            End Get
+            Set(ByVal value As Integer)
+                Minimum = value
+            End Set
+        End Property
+        Public Property ViewStyle As TrackBarViewStyle
+    End Class
+
 End Namespace

@@ -1210,6 +1210,7 @@ Namespace Infragistics.Win.UltraWinGrid
     Public Class UltraCombo
         Inherits UltraDropDownBase
         Public Event ValueChanged As EventHandler
+        Public Property DisplayStyle As EmbeddableElementDisplayStyle
         Public Property AlwaysInEditMode As Boolean
         Public Property CharacterCasing As CharacterCasing
         Public Property LimitToList As Boolean

@@ -168,6 +168,21 @@ Namespace Infragistics.Win.UltraWinListView
     End Class
 
     ''' <summary>The list view.</summary>
+    Public Class UltraListViewMainColumn
+        Private ReadOnly m_Owner As ListView
+        Friend Sub New(owner As ListView)
+            m_Owner = owner
+        End Sub
+        Public Property Text As String
+            Get
+                Return If(m_Owner.Columns.Count = 0, "", m_Owner.Columns(0).Text)
+            End Get
+            Set(value As String)
+                If m_Owner.Columns.Count = 0 Then m_Owner.Columns.Add(value, 150) Else m_Owner.Columns(0).Text = value
+            End Set
+        End Property
+    End Class
+
     Public Class UltraListView
         Inherits ListView
         Implements ISupportInitialize
@@ -211,6 +226,14 @@ Namespace Infragistics.Win.UltraWinListView
         Public ReadOnly Property ViewSettingsList As New ViewSettingsList()
         Public ReadOnly Property ViewSettingsDetails As New ViewSettingsDetails()
         Public ReadOnly Property ItemSettings As New ItemSettings()
+        Private m_MainColumn As UltraListViewMainColumn
+        ''' <summary>The column of the items' own text: the list view's first column header.</summary>
+        Public ReadOnly Property MainColumn As UltraListViewMainColumn
+            Get
+                If m_MainColumn Is Nothing Then m_MainColumn = New UltraListViewMainColumn(Me)
+                Return m_MainColumn
+            End Get
+        End Property
         Public Shadows Property BorderStyle As UIElementBorderStyle
         Public Property Appearance As New Appearance()
         Public Property UseAppStyling As Boolean = True

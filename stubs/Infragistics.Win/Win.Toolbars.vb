@@ -397,6 +397,98 @@ Namespace Infragistics.Win.UltraWinToolbars
         Public Sub New(key As String)
             MyBase.New(key)
         End Sub
+        Public ReadOnly Property Items As New GalleryToolItemCollection()
+        Public ReadOnly Property Groups As New GalleryToolItemGroupCollection()
+        Public ReadOnly Property GroupFilters As New List(Of GalleryToolItemGroupFilter)()
+        Public ReadOnly Property ItemSettings As New GalleryToolItemSettings()
+        Public ReadOnly Property ItemPadding As New GalleryToolPadding()
+        Public Property ItemStyle As ItemStyle = ItemStyle.ImageOnly
+        Public Property MinPreviewColumns As Integer
+        Public Property MaxPreviewColumns As Integer
+        Public Property MinDropDownColumns As Integer
+        Public Property MaxDropDownColumns As Integer
+        Public Property PreferredDropDownColumns As Integer
+        Public Property ItemSizeInPreview As Size
+        Public Property ItemSizeInDropDown As Size
+    End Class
+
+    Public Enum ItemStyle
+        [Default] = 0
+        ImageOnly
+        ImageAboveText
+        ImageAndText
+        TextOnly
+    End Enum
+
+    Public Class GalleryToolPadding
+        Public Property Left As Integer
+        Public Property Top As Integer
+        Public Property Right As Integer
+        Public Property Bottom As Integer
+    End Class
+
+    Public Class GalleryToolItemSettings
+        Public Property Appearance As New Appearance()
+    End Class
+
+    ''' <summary>One item of a gallery tool, by Key.</summary>
+    Public Class GalleryToolItem
+        Public Sub New(key As String)
+            Me.Key = key
+        End Sub
+        Public Property Key As String
+        Public Property Title As String
+        Public Property Description As String
+        Public Property ToolTipTextFormatted As String
+        Public Property Tag As Object
+        Public ReadOnly Property Settings As New GalleryToolItemSettings()
+    End Class
+
+    Public Class GalleryToolItemCollection
+        Inherits Collection(Of GalleryToolItem)
+        Default Public Overloads ReadOnly Property Item(key As String) As GalleryToolItem
+            Get
+                For Each i In Me
+                    If String.Equals(i.Key, key, StringComparison.OrdinalIgnoreCase) Then Return i
+                Next
+                Throw New KeyNotFoundException(key)
+            End Get
+        End Property
+    End Class
+
+    ''' <summary>A named group of a gallery; Items holds the keys of the gallery's items in it.</summary>
+    Public Class GalleryToolItemGroup
+        Public Sub New(key As String, text As String)
+            Me.Key = key
+            Me.Text = text
+        End Sub
+        Public Property Key As String
+        Public Property Text As String
+        Public ReadOnly Property Items As New List(Of String)()
+    End Class
+
+    Public Class GalleryToolItemGroupCollection
+        Inherits Collection(Of GalleryToolItemGroup)
+        Default Public Overloads ReadOnly Property Item(key As String) As GalleryToolItemGroup
+            Get
+                For Each g In Me
+                    If String.Equals(g.Key, key, StringComparison.OrdinalIgnoreCase) Then Return g
+                Next
+                Throw New KeyNotFoundException(key)
+            End Get
+        End Property
+    End Class
+
+    ''' <summary>A filter of a gallery that shows only the named groups.</summary>
+    Public Class GalleryToolItemGroupFilter
+        Public Sub New(key As String, text As String, groupKeys As String())
+            Me.Key = key
+            Me.Text = text
+            Me.GroupKeys.AddRange(groupKeys)
+        End Sub
+        Public Property Key As String
+        Public Property Text As String
+        Public ReadOnly Property GroupKeys As New List(Of String)()
     End Class
 
     ''' <summary>Tools by index or key. The manager's own collection holds the tools; the others hold instances of them.</summary>
@@ -792,12 +884,17 @@ Namespace Infragistics.Win.UltraWinToolbars
 
     Public Class GalleryToolItemEventArgs
         Inherits EventArgs
-        Public Sub New(tool As ToolBase, item As Object)
-            Me.Tool = tool
+        Public Sub New(tool As PopupGalleryTool, item As GalleryToolItem)
+            Me.GalleryTool = tool
             Me.Item = item
         End Sub
+        Public ReadOnly Property GalleryTool As PopupGalleryTool
         Public ReadOnly Property Tool As ToolBase
-        Public ReadOnly Property Item As Object
+            Get
+                Return GalleryTool
+            End Get
+        End Property
+        Public ReadOnly Property Item As GalleryToolItem
     End Class
 #End Region
 
@@ -911,6 +1008,10 @@ Namespace Infragistics.Win.UltraWinToolbars
             RaiseEvent ToolClick(Me, e)
         End Sub
 
+        Protected Friend Sub OnGalleryToolItemClick(e As GalleryToolItemEventArgs)
+            RaiseEvent GalleryToolItemClick(Me, e)
+        End Sub
+
         Protected Friend Sub OnToolValueChanged(e As ToolEventArgs)
             RaiseEvent ToolValueChanged(Me, e)
         End Sub
@@ -949,6 +1050,18 @@ Namespace Infragistics.Win.UltraWinToolbars
             Dim item As New ToolStripMenuItem(props.Caption) With {.Enabled = props.Enabled, .Visible = props.Visible, .ToolTipText = props.ToolTipText}
             Dim img = TryCast(props.AppearancesSmall.Appearance.Image, Image)
             If img IsNot Nothing Then item.Image = img
+            Dim gallery = TryCast(tool.RootTool(), PopupGalleryTool)
+            If gallery IsNot Nothing AndAlso gallery.Items.Count > 0 Then
+                For Each galleryItem In gallery.Items
+                    Dim entry As New ToolStripMenuItem(If(galleryItem.Title, galleryItem.Key)) With {.ToolTipText = galleryItem.ToolTipTextFormatted}
+                    Dim galleryImage = TryCast(galleryItem.Settings.Appearance.Image, Image)
+                    If galleryImage IsNot Nothing Then entry.Image = galleryImage
+                    Dim clicked = galleryItem
+                    AddHandler entry.Click, Sub() OnGalleryToolItemClick(New GalleryToolItemEventArgs(gallery, clicked))
+                    item.DropDownItems.Add(entry)
+                Next
+                Return item
+            End If
             Dim menu = TryCast(tool, PopupMenuTool)
             If menu IsNot Nothing Then
                 For Each child In menu.Tools
