@@ -46,6 +46,9 @@ Public Class DataServerTests
         Public Function CheckAsync() As Task(Of ServerReplyContext)
             Return CheckConnectionAsync()
         End Function
+        Public Function TermsToSyncAsync(Since As Date) As Task(Of ServerLKModelListReplyContext(Of AcademicYearTermModel))
+            Return GetToSyncAsync(Of AcademicYearTermModel)("AcademicYearTerm", Since, 0, 10, Guid.Empty, Guid.Empty, DataEnums.SyncSplitModeEnum.Full)
+        End Function
     End Class
 
     Private Shared Function NewTerm(Year As Guid, Dsc As String) As AcademicYearTermModel
@@ -107,6 +110,13 @@ Public Class DataServerTests
             Assert.True(Sync.Success, Sync.ErrorContext?.Message)
             Assert.Equal(2, Sync.TotalLKRecords)
             Assert.Equal("Spring", Assert.Single(Sync.ModelList).AcademicYearTermDsc)
+            ' 054's base proxy reads the same take with Newtonsoft.
+            Using SharedProxy As New ConnectionProxy With {.UseMasterDatabase = True}
+                Dim SharedSync = Await SharedProxy.TermsToSyncAsync(Before)
+                Assert.True(SharedSync.Success, SharedSync.ErrorContext?.Message)
+                Assert.Equal(2, SharedSync.TotalLKRecords)
+                Assert.Equal(2, SharedSync.ModelList.Count)
+            End Using
 
             Terms(1).MarkAsDeleted()
             Assert.True((Await Proxy.UpdateAcademicYearTermModelListAsync(Terms)).Success)
