@@ -97,6 +97,26 @@ Public Class PlatformHelper
         End Try
     End Sub
 
+    ''' <summary>
+    ''' The form the Xperios start calls: the Xperios settings file, with a failed read returned in the reply.
+    ''' </summary>
+    Public Function LoadConfig() As ServerReplyContext Implements IPlatformHelper.LoadConfig
+        Dim Reply As New ServerReplyContext
+        LoadConfig("Xperios")
+        If ConfigViewModel Is Nothing Then
+            Reply.SetError("Load Config", "Invalid Tortenix Config File - " & ConfigFileName, "")
+        End If
+        Return Reply
+    End Function
+
+    Public Sub ForceShutdown() Implements IPlatformHelper.ForceShutdown
+        Application.Current.Shutdown()
+    End Sub
+
+    Public Sub InvokeUI(ByVal Action As Action) Implements IPlatformHelper.InvokeUI
+        Application.Current.Dispatcher.Invoke(Action)
+    End Sub
+
     Public Overridable Sub DisplayConfigWindow() Implements IPlatformHelper.DisplayConfigWindow
 
         Dim ProxyWindow As winProxyOptions = New winProxyOptions With {.DataContext = Me}
@@ -172,16 +192,16 @@ Public Class PlatformHelper
         WPF_DisplayMessage(Title, Message)
     End Sub
 
-    Public Sub DisplayErrorMessage(ByVal Title As String, ByVal Message As String) Implements IPlatformHelper.DisplayErrorMessage
-        WPF_DisplayErrorMessage(Title, Message)
+    Public Sub DisplayErrorMessage(ByVal Title As String, ByVal Message As String, Optional ByVal SetOwner As Boolean = True) Implements IPlatformHelper.DisplayErrorMessage
+        WPF_DisplayErrorMessage(Title, Message, SetOwner)
     End Sub
 
-    Public Sub DisplayErrorMessage(ByVal Title As String, ByVal ErrorContext As IErrorContext) Implements IPlatformHelper.DisplayErrorMessage
-        WPF_DisplayErrorMessage(Title, ErrorContext)
+    Public Sub DisplayErrorMessage(ByVal Title As String, ByVal ErrorContext As IErrorContext, Optional ByVal SetOwner As Boolean = True) Implements IPlatformHelper.DisplayErrorMessage
+        WPF_DisplayErrorMessage(Title, ErrorContext, SetOwner)
     End Sub
 
-    Public Sub DisplayErrorMessage(ByVal Title As String, ByVal ex As System.Exception) Implements IPlatformHelper.DisplayErrorMessage
-        WPF_DisplayErrorMessage(Title, ex)
+    Public Sub DisplayErrorMessage(ByVal Title As String, ByVal ex As System.Exception, Optional ByVal SetOwner As Boolean = True) Implements IPlatformHelper.DisplayErrorMessage
+        WPF_DisplayErrorMessage(Title, ex, SetOwner)
     End Sub
 
     Public Function Question(ByVal Title As String, ByVal Message As String) As Boolean Implements IPlatformHelper.Question
@@ -372,23 +392,23 @@ Public Class PlatformHelper
         End If
     End Function
 
-    Public Sub WPF_DisplayErrorMessage(ByVal Title As String, ByVal Message As String)
+    Public Sub WPF_DisplayErrorMessage(ByVal Title As String, ByVal Message As String, Optional ByVal SetOwner As Boolean = True)
         If Application.Current Is Nothing Then
             MessageBox.Show(Message, Title)
         ElseIf Application.Current.Dispatcher.CheckAccess Then
 
 
             Dim MDW As New winShowError
-            MDW.Owner = Application.Current.MainWindow
+            If SetOwner Then MDW.Owner = Application.Current.MainWindow
             MDW.Display(Title, Message)
 
         Else
-            Application.Current.Dispatcher.Invoke(Sub() Me.WPF_DisplayErrorMessage(Title, Message))
+            Application.Current.Dispatcher.Invoke(Sub() Me.WPF_DisplayErrorMessage(Title, Message, SetOwner))
         End If
     End Sub
 
 
-    Public Sub WPF_DisplayErrorMessage(ByVal Title As String, ByVal ErrorContext As IErrorContext)
+    Public Sub WPF_DisplayErrorMessage(ByVal Title As String, ByVal ErrorContext As IErrorContext, Optional ByVal SetOwner As Boolean = True)
         If Application.Current Is Nothing Then
             MessageBox.Show(GetFullErrorMessage(ErrorContext) & vbCrLf & ErrorContext.AdditionalInformation, Title)
         ElseIf Application.Current.Dispatcher.CheckAccess Then
@@ -397,7 +417,7 @@ Public Class PlatformHelper
             Else
                 If ErrorContext.IsFatal Then
                     Dim MDW As New winShowErrorDetailed
-                    MDW.Owner = Application.Current.MainWindow
+                    If SetOwner Then MDW.Owner = Application.Current.MainWindow
                     MDW.Display(Title, ErrorContext)
                 Else
                     Dim MDW As New winShowError
@@ -407,21 +427,21 @@ Public Class PlatformHelper
 
 
         Else
-            Application.Current.Dispatcher.Invoke(Sub() Me.WPF_DisplayErrorMessage(Title, ErrorContext))
+            Application.Current.Dispatcher.Invoke(Sub() Me.WPF_DisplayErrorMessage(Title, ErrorContext, SetOwner))
         End If
     End Sub
 
-    Public Sub WPF_DisplayErrorMessage(ByVal Title As String, ByVal ex As Exception)
+    Public Sub WPF_DisplayErrorMessage(ByVal Title As String, ByVal ex As Exception, Optional ByVal SetOwner As Boolean = True)
         If Application.Current Is Nothing Then
             MessageBox.Show(GetFullErrorMessage(ex), Title)
         ElseIf Application.Current.Dispatcher.CheckAccess Then
 
             Dim MDW As New winShowError
-            MDW.Owner = Application.Current.MainWindow
+            If SetOwner Then MDW.Owner = Application.Current.MainWindow
             MDW.Display(Title, ex)
 
         Else
-            Application.Current.Dispatcher.Invoke(Sub() Me.WPF_DisplayErrorMessage(Title, ex))
+            Application.Current.Dispatcher.Invoke(Sub() Me.WPF_DisplayErrorMessage(Title, ex, SetOwner))
         End If
     End Sub
 

@@ -13,7 +13,7 @@ Public Class SpreadsheetViewModel
     Dim m_SpreadsheetName As String
     Dim m_Workbook As Workbook
 
-    Public Property SpreadsheetFileName As String
+    Public Property SpreadsheetFileName As String Implements ISpreadsheetViewModel.SpreadsheetFileName
         Get
             Return m_FileName
         End Get
@@ -24,7 +24,7 @@ Public Class SpreadsheetViewModel
         End Set
     End Property
 
-    Public Property SpreadsheetName As String
+    Public Property SpreadsheetName As String Implements ISpreadsheetViewModel.SpreadsheetName
         Get
             Return m_SpreadsheetName
         End Get
@@ -35,7 +35,7 @@ Public Class SpreadsheetViewModel
         End Set
     End Property
 
-    Public Property Workbook As Workbook Implements ISpreadsheetViewModel.Workbook
+    Public Property Workbook As Workbook
 
         Get
             Return m_Workbook
@@ -56,6 +56,8 @@ Public Class SpreadsheetViewModel
     End Property
 
     Public Property IsOpen As Boolean Implements ISpreadsheetViewModel.IsOpen
+
+    Public Property SpreadsheetDataType As Type Implements ISpreadsheetViewModel.SpreadsheetDataType
 
     Dim m_ucExcel As ucExcel
     Public Property ucExcel As ucExcel
@@ -111,7 +113,7 @@ Public Class SpreadsheetViewModel
     End Property
 
     Dim m_Heading As String
-    Public Property Heading As String
+    Public Property Heading As String Implements ISpreadsheetViewModel.Heading
 
         Get
             Return m_Heading

@@ -4,6 +4,8 @@ Imports Tortenix.Core.ViewModels
 Public Class StyleManager
 	Implements iStyleManager
 
+	Private Shared CurrentTheme As String = ""
+
 	''' <summary>
 	''' Each call adds two more merged dictionaries without removing earlier ones. Tortenix.xaml
 	''' is added last, so its keys win over the theme file.
@@ -12,6 +14,7 @@ Public Class StyleManager
 		If Application.Current Is Nothing Then
 			Return
 		End If
+		CurrentTheme = ThemeName
 		Dim dictionary6 As New ResourceDictionary()
 		' "Dark" loads Themes/TortenixDark.xaml. Setting Source fails when that file is
 		' missing.
@@ -22,4 +25,8 @@ Public Class StyleManager
 		resDictionary.Source = New Uri("pack://application:,,,/Tortenix.Core.WPF;component/Themes/Tortenix.xaml", UriKind.Absolute)
 		Application.Current.Resources.MergedDictionaries.Add(resDictionary)
 	End Sub
+
+	Public Function GetCurrentTheme() As String Implements IStyleManager.GetCurrentTheme
+		Return CurrentTheme
+	End Function
 End Class

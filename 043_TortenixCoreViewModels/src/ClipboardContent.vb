@@ -18,6 +18,23 @@ Public Class ClipboardContent
     TextXml
     DataObject
     ClipboardError
+    ' The names the platform helpers and the issue view models give the same payloads.
+    Audio = AudioStream
+    File = FileList
+    PNG = Image
+    HTML = TextHTML
+    RTF = TextRTF
+    Rft = TextRTF
+    CommaSeparatedValue = TextCSV
+    Csv = TextCSV
+    Text = TextPlain
+    Txt = TextPlain
+    UnicodeText = TextUnicode
+    UniCodeTxt = TextUnicode
+    Xaml = TextXml
+    NonText = DataObject
+    ClipboardException = ClipboardError
+    [Error] = ClipboardError
   End Enum
 
 

@@ -9,6 +9,8 @@ Partial Public Class HelpPopupViewModel
         TopRight
         BottomLeft
         BottomRight
+        ' In the middle of the window, with no corner pointer.
+        MIDDLE = InWindow
     End Enum
 
     Private ReadOnly HelpTimer As Timer

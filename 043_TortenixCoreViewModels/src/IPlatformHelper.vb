@@ -10,6 +10,7 @@ Partial Public Interface IPlatformHelper
   Sub LoadConfig(ProductName As String)
   Sub DisplayConfigWindow()
   ReadOnly Property TortenixConfigViewModel As TortenixConfigViewModel
+  ReadOnly Property WindowIcon As String
   ''' <summary>
   ''' Folder paths depend on ProductName and IsProduction. The temp and executing folders take
   ''' neither.
@@ -26,12 +27,6 @@ Partial Public Interface IPlatformHelper
   Function GetImageFromStorageAsync() As Task(Of StorageFile)
   Function TakePictureAsync() As Task(Of Byte())
   Sub DisplayMessage(Title As String, Message As String)
-  Sub DisplayErrorMessage(Title As String, Message As String)
-  ''' <summary>
-  ''' Three DisplayErrorMessage overloads take message text, an IErrorContext or an Exception.
-  ''' </summary>
-  Sub DisplayErrorMessage(Title As String, ErrorContext As IErrorContext)
-  Sub DisplayErrorMessage(Title As String, ex As Exception)
   Function Question(Title As String, Message As String) As Boolean
   Function QuestionAsync(Title As String, Message As String) As Task(Of Boolean)
   ''' <summary>

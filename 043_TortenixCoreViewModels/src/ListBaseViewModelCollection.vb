@@ -151,7 +151,7 @@ Public Class ListBaseViewModelCollection(Of T As {Class, IListItemBaseViewModel}
     End Property
 
     Private m_IsDependancyViewModel As Boolean
-    Friend Property IsDependancyViewModel As Boolean
+    Public Property IsDependancyViewModel As Boolean
         Get
             Return m_IsDependancyViewModel
         End Get

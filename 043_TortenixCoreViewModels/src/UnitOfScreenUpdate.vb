@@ -27,6 +27,11 @@ Public Class UnitOfScreenUpdate
         Me.UpdateableViewModel.UpdateProgress += IncrementBy
     End Sub
 
+    Public Async Function IncrementProgressAsync(Optional IncrementBy As Integer = 1) As Task
+        ' The increment runs on a thread-pool thread, not the caller's.
+        Await Task.Run(Sub() Me.UpdateableViewModel.UpdateProgress += IncrementBy)
+    End Function
+
     Private disposedValue As Boolean
     Protected Overridable Sub Dispose(disposing As Boolean)
         ' InvokeEndScreenUpdate runs only on the first Dispose.
