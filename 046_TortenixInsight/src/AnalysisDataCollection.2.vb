@@ -99,19 +99,4 @@ Partial Public Class AnalysisDataCollection
         End Set
     End Property
 
-    Public Property ParentWorkspace As AnalysisWorkspace
-
-    Public Property SourceAnalysisDataCollection As AnalysisDataCollection
-    Public Property SourceDataCollectionColumns As List(Of AnalysisDataCollection.DataCollectionColumn)
-    Public Property SavedDataCollectionColumns As List(Of AnalysisDataCollection.DataCollectionColumn)
-    Public Property DataCollectionSummarys As List(Of AnalysisDataCollection.DataCollectionSummary)
-
-    Public Property DerivedType As enumDerivedType
-    Public Property Key As System.Guid
-    Public Property DynamicMenuItem As Tortenix.CoreV4.DynamicMenuItem
-    ''' <summary>
-    ''' Defaults to True unless a caller turns it off.
-    ''' </summary>
-    Public Property CloseInsightOnFail As Boolean = True
-
 End Class

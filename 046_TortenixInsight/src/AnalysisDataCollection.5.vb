@@ -8,10 +8,6 @@ Imports Infragistics.Win.UltraWinStatusBar
 Partial Public Class AnalysisDataCollection
     Inherits System.Windows.Forms.UserControl
 
-    Public Property dsSchemaInfo As System.Data.DataSet
-    Public Property DataSource As System.Data.DataSet
-    Public Property ParentWorkspace As AnalysisWorkspace
-
     Public Delegate Sub CurrentPageChangedEventHandler(ByVal Sender As Object, ByVal e As System.EventArgs)
     Public Delegate Sub DataReadEventHandler(ByVal sender As Object, ByVal e As ReadReportData_EventArgs)
     Public Delegate Sub DefinitionDesignFieldExplorerSelectedEventHandler(ByVal Sender As Object, ByVal e As DesignUIToolBoxItemSelected_EventArgs)

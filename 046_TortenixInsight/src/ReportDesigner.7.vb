@@ -17,13 +17,6 @@ Partial Public Class ReportDesigner
     Public Delegate Sub ToolboxItemSelectedEventHandler(ByVal Sender As Object, ByVal e As DesignUIToolBoxItemSelected_EventArgs)
     Public Delegate Sub UIElementMouseOverEventHandler(ByVal Sender As Object, ByVal e As DesignUICanvas_UIElementMouseOver_EventArgs)
 
-    ''' <summary>
-    ''' Serialised design snapshots. UndoPosition is the number of entries up to the current
-    ''' state.
-    ''' </summary>
-    Friend Property UndoList As List(Of String)
-    Friend Property UndoPosition As Integer
-
 #Region "Additional Functions related to moving between reports and tabs, adding and deleteing report elements"
 
 #Region "Functions that update the design in real time"
@@ -196,10 +189,6 @@ Partial Public Class ReportDesigner
 
 #Region "Functions that support the undo facility"
 
-    ''' <summary>
-    ''' Image copies keyed by undo position, saved only when images may have changed.
-    ''' </summary>
-    Private Property UndoImageList As Dictionary(Of Integer, Dictionary(Of String, ReportImage))
     Private Sub SaveState()
         Dim RptSerialiser As New ReportSerialiser
         ' Saving after an undo drops every snapshot from UndoPosition on, so the redo states

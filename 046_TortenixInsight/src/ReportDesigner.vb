@@ -32,8 +32,8 @@ Partial Public Class ReportDesigner
     Friend WithEvents tabControl As Infragistics.Win.UltraWinTabControl.UltraTabControl
     Friend WithEvents UltraTabSharedControlsPage1 As Infragistics.Win.UltraWinTabControl.UltraTabSharedControlsPage
     Friend WithEvents UltraTabPageControl1 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
-    Friend WithEvents UIElementPropertyGrid As Tortenix.Insight.ReportDesignControls.DesignUIElementPropertyGrid
-    Friend WithEvents UiElementExplorer As Tortenix.Insight.ReportDesignControls.DesignUIElementExplorer
+    Friend WithEvents UIElementPropertyGrid As Tortenix.Insight.DesignUIElementPropertyGrid
+    Friend WithEvents UiElementExplorer As Tortenix.Insight.DesignUIElementExplorer
     Friend WithEvents tvFieldExplorer As Infragistics.Win.UltraWinTree.UltraTree
     Friend WithEvents txtReceiveDesignFocus As System.Windows.Forms.TextBox
     Friend WithEvents WindowDockingArea2 As Infragistics.Win.UltraWinDock.WindowDockingArea

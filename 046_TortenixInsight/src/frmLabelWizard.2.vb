@@ -15,7 +15,6 @@ Partial Public Class frmLabelWizard : Inherits CoreV4.frmBase
 
 #Region "Declarations"
 
-    Dim LabelDocument As LabelDocument
     Dim DocumentsLoaded As Boolean = False
     Dim isSpecifieldLabel As Boolean = False
     Dim SpecificLabelName As String = ""

@@ -3,7 +3,6 @@ Imports Infragistics.Win.UltraWinTree
 Partial Public Class frmReportWizard
     Inherits Tortenix.CoreV4.frmBase
 
-    Public Property ReportDocument As ReportDocument
     Private Sub btnExistingDefinition_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExistingDefinition.Click
         Dim _dirPath As String    'The path to the Config file for the system.
         If CoreV4.Common.DashboardBaseAssembly IsNot Nothing Then

@@ -15,7 +15,7 @@ Partial Public Class frmReportWizard
         Dim oHeader As Header = Me.ReportDocument.Design.PageHeader
 
         For Each oSubArea As SubArea In Me.ReportDocument.Design.PageHeader.SubAreas
-            For Each oDispObject As ReportTypes.DisplayObject In oSubArea.DisplayObjects
+            For Each oDispObject As DisplayObject In oSubArea.DisplayObjects
                 If oDispObject.DisplayObjectType = DisplayObjectTypeEnum.TextField Then
                     Dim tf As TextField = CType(oDispObject, TextField)
                     If tf.LinkedDetailField <> "" Then
@@ -38,7 +38,7 @@ Partial Public Class frmReportWizard
         Dim oDetail As Detail = Me.GetReportDetailSegmentDesign
 
         For Each oArea As SubArea In oDetail.SubAreas
-            For Each oDispObject As ReportTypes.DisplayObject In oArea.DisplayObjects
+            For Each oDispObject As DisplayObject In oArea.DisplayObjects
                 If oDispObject.Name = FieldName Then
                     Return oDispObject.HorizOffset
                 End If
@@ -52,7 +52,7 @@ Partial Public Class frmReportWizard
         Dim oDetail As Detail = Me.GetReportDetailSegmentDesign
 
         For Each oArea As SubArea In oDetail.SubAreas
-            For Each oDispObject As ReportTypes.DisplayObject In oArea.DisplayObjects
+            For Each oDispObject As DisplayObject In oArea.DisplayObjects
                 If oDispObject.Name = FieldName Then
                     Return oDispObject.VertOffset
                 End If
@@ -69,19 +69,19 @@ Partial Public Class frmReportWizard
     ''' </summary>
     Private Sub AssignSummaryFieldPositions()
         Dim oDetail As Detail = Me.GetReportDetailSegmentDesign
-        Dim oSegment As ReportTypes.SegmentBase
+        Dim oSegment As SegmentBase
 
         oSegment = Me.ReportDocument.Design
         While Not oSegment Is Nothing
             'Assign the summary fields location...
             For Each oArea As SubArea In oSegment.Footer.SubAreas
-                For Each oDispObject As ReportTypes.DisplayObject In oArea.DisplayObjects
-                    If TypeOf oDispObject Is ReportTypes.SummaryField Then
+                For Each oDispObject As DisplayObject In oArea.DisplayObjects
+                    If TypeOf oDispObject Is SummaryField Then
                         For Each oDetArea As SubArea In oDetail.SubAreas
                             ' Each detail display object must be a BaseField, or the loop's
                             ' implicit cast throws.
-                            For Each oDetField As ReportTypes.BaseField In oDetArea.DisplayObjects
-                                If oDetField.Name = CType(oDispObject, ReportTypes.SummaryField).DetailFieldName Then
+                            For Each oDetField As BaseField In oDetArea.DisplayObjects
+                                If oDetField.Name = CType(oDispObject, SummaryField).DetailFieldName Then
                                     oDispObject.VertOffset = CShort(oDetField.VertOffset + 30)
                                     oDispObject.HorizOffset = oDetField.HorizOffset
                                     ' Leaves only this sub-area's loop, so a match in a later
@@ -108,7 +108,7 @@ Partial Public Class frmReportWizard
     ''' Nothing only when the design itself is Nothing.
     ''' </summary>
     Private Function GetReportDetailSegmentDesign() As Detail
-        Dim oSegment As ReportTypes.SegmentBase
+        Dim oSegment As SegmentBase
         oSegment = Me.ReportDocument.Design
         While Not oSegment Is Nothing
             If oSegment.ChildBands.Count <> 0 Then
@@ -126,7 +126,7 @@ Partial Public Class frmReportWizard
     ''' </summary>
     Private Function GetReportBandCount() As Integer
         Dim iCount As Integer = 0
-        Dim oSegment As ReportTypes.SegmentBase
+        Dim oSegment As SegmentBase
         oSegment = Me.ReportDocument.Design
         While Not oSegment Is Nothing
             If oSegment.ChildBands.Count <> 0 Then

@@ -353,10 +353,10 @@ Public Class ucSaveDefinitionAs
         If SaveToClipboard Then
             Dim R As New ReportSerialiser
             Select Case vmInsightDocument.TortenixDocumentType
-                Case IInsightDocumentViewModel.TortenixDocumentTypeEnum.tortenixReport
+                Case IInsightDocumentViewModel.TortenixDocumentTypeEnum.Report
                     R.SaveDesign("", vmInsightDocument.Design)
 
-                Case IInsightDocumentViewModel.TortenixDocumentTypeEnum.tortenixLabel
+                Case IInsightDocumentViewModel.TortenixDocumentTypeEnum.Label
 
             End Select
 
@@ -385,7 +385,7 @@ Public Class ucSaveDefinitionAs
             Try
                 FullName = ""
                 Select Case vmInsightDocument.TortenixDocumentType
-                    Case IInsightDocumentViewModel.TortenixDocumentTypeEnum.tortenixReport
+                    Case IInsightDocumentViewModel.TortenixDocumentTypeEnum.Report
                         ' The extension follows the design kind: a template gets .tplx, an
                         ' InsightView layout .rptx, anything else .ltrx. Mid from Len-4 takes the
                         ' last five characters. For example "Sales.rptx" (10 chars) gives ".rptx"
@@ -430,7 +430,7 @@ Public Class ucSaveDefinitionAs
                             ' Only the file name is stored here, not the folder.
                             vmInsightDocument.DesignFileName = Path.GetFileName(FullName)
                         End If
-                    Case IInsightDocumentViewModel.TortenixDocumentTypeEnum.tortenixLabel
+                    Case IInsightDocumentViewModel.TortenixDocumentTypeEnum.Label
                         ' Same rule as for reports: "Tag" becomes "Tag.lblx", and "Tag.lblx" is
                         ' left unchanged.
                         If Len(DefinitionName) > 4 AndAlso

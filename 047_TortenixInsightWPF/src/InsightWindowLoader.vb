@@ -48,8 +48,8 @@ Public Class InsightWindowLoader
 
 		Dim PrintTicket As PrintTicket = Nothing
 
-		If InsightViewModel.CurrentInsightDocumentViewModel.TortenixDocumentType = IInsightDocumentViewModel.TortenixDocumentTypeEnum.ReportDocument Then
-			Dim ReportViewModel As InsightDocumentReportViewModel = CType(InsightViewModel.CurrentInsightDocumentViewModel, InsightDocumentReportViewModel)
+		If InsightViewModel.CurrentDocument.TortenixDocumentType = IInsightDocumentViewModel.TortenixDocumentTypeEnum.Report Then
+			Dim ReportViewModel As InsightDocumentReportViewModel = CType(InsightViewModel.CurrentDocument, InsightDocumentReportViewModel)
 			'PrintTicket Orientation
 			Dim PrintTicketOrientation = PageOrientation.Portrait
 
@@ -96,13 +96,13 @@ Public Class InsightWindowLoader
 			dlg.PrintQueue.UserPrintTicket = PrintTicket
 			dlg.PrintQueue.DefaultPrintTicket = PrintTicket
 
-			Console.WriteLine("Window Loader - Thread Is " & Threading.Thread.CurrentThread.ManagedThreadId)
+			Console.WriteLine("Window Loader - Thread Is " & System.Threading.Thread.CurrentThread.ManagedThreadId)
 
 			' The page size comes from the ticket's media size, so landscape uses the swapped
 			' dimensions.
 			Dim Paginator = New InsightPaginator(InsightViewModel, SectionIDX, New Size(PrintTicket.PageMediaSize.Width, PrintTicket.PageMediaSize.Height), dlg.PageRangeSelection, dlg.PageRange)
 
-			dlg.PrintDocument(Paginator, InsightViewModel.CurrentInsightDocumentViewModel.DocumentName)
+			dlg.PrintDocument(Paginator, InsightViewModel.CurrentDocument.DocumentName)
 			' Clears the progress text once PrintDocument returns.
 			InsightViewModel.ProgressStage = ""
 		Else

@@ -54,7 +54,7 @@ Public Class InsightPaginator
 				PageToRender = pageNumber
 
 			Case PageRangeSelection.CurrentPage
-				PageToRender = CType(InsightViewModel.CurrentInsightDocumentViewModel, InsightDocumentReportViewModel).PageNo
+				PageToRender = CType(InsightViewModel.CurrentDocument, InsightDocumentReportViewModel).PageNo
 
 			Case PageRangeSelection.UserPages
 				PageToRender = pageNumber + Me.PageRange.PageFrom - 1
@@ -68,7 +68,7 @@ Public Class InsightPaginator
 
 			Dim PageCounter As Integer = 0
 
-			For Each InsightDocumentData In CType(InsightViewModel.CurrentInsightDocumentViewModel, InsightDocumentReportViewModel).InsightDocumentDataList
+			For Each InsightDocumentData In CType(InsightViewModel.CurrentDocument, InsightDocumentReportViewModel).InsightDocumentDataList
 				If PageCounter + InsightDocumentData.InsightRenderDocument.Pages.Count > PageToRender Then
 					InsightRenderPage = InsightDocumentData.InsightRenderDocument.Pages(PageToRender - PageCounter)
 					Exit For
@@ -78,7 +78,7 @@ Public Class InsightPaginator
 			Next
 		Else
 
-			InsightRenderPage = CType(InsightViewModel.CurrentInsightDocumentViewModel, InsightDocumentReportViewModel).InsightDocumentDataList(Me.SectionIDX).InsightRenderDocument.Pages(PageToRender)
+			InsightRenderPage = CType(InsightViewModel.CurrentDocument, InsightDocumentReportViewModel).InsightDocumentDataList(Me.SectionIDX).InsightRenderDocument.Pages(PageToRender)
 
 		End If
 
@@ -128,14 +128,14 @@ Public Class InsightPaginator
 					If Me.SectionIDX = -1 Then
 						Dim TotalPageCounter As Integer = 0
 						' Need to work out Number of pages for all sections
-						For Each InsightDocumentData In CType(InsightViewModel.CurrentInsightDocumentViewModel, InsightDocumentReportViewModel).InsightDocumentDataList
+						For Each InsightDocumentData In CType(InsightViewModel.CurrentDocument, InsightDocumentReportViewModel).InsightDocumentDataList
 
 							TotalPageCounter += InsightDocumentData.InsightRenderDocument.Pages.Count
 
 						Next
 						Return TotalPageCounter
 					Else
-						Return CType(InsightViewModel.CurrentInsightDocumentViewModel, InsightDocumentReportViewModel).InsightDocumentDataList(Me.SectionIDX).InsightRenderDocument.Pages.Count
+						Return CType(InsightViewModel.CurrentDocument, InsightDocumentReportViewModel).InsightDocumentDataList(Me.SectionIDX).InsightRenderDocument.Pages.Count
 					End If
 
 				Case PageRangeSelection.CurrentPage
