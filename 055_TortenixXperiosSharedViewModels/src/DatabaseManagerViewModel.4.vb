@@ -79,7 +79,7 @@ Partial Public MustInherit Class DatabaseManagerViewModel
                     ' flag.
                     Await LocalDatabase.CloseConnections
 
-                    Dim DownloadProgress As Action(Of Integer) = Sub(Percentage) XperiosViewModel.ConsoleViewModel.UpdateSyncDownloadProgress(Percentage)
+                    Dim DownloadProgress As Action(Of Integer) = Sub(Percentage) XperiosViewModel.ConsoleViewModel.SyncDownloadProgress = Percentage
                     XperiosViewModel.ConsoleViewModel.ShowSyncDownloadProgress = True
                     ConnReplyContext = Await LocalDatabase.OpenLocalDatabase(ProxyHelper.CustomerNo, True, DownloadProgress)
                     XperiosViewModel.ConsoleViewModel.ShowSyncDownloadProgress = False

@@ -46,7 +46,7 @@ Partial Public MustInherit Class DatabaseManagerViewModel
 
                             If lSyncBean.Offset = 0 Then 'Only write the first time around. Continuations will append.
 
-                                DisplayMessageAction(lSyncBean.SyncTable.ResolvedTableName, lSyncBean.SyncTable.TableName, FormatTimeSpan(SyncSW), False)
+                                DisplayMessageAction.Invoke(lSyncBean.SyncTable.ResolvedTableName, lSyncBean.SyncTable.TableName, FormatTimeSpan(SyncSW), False)
 
                             End If
 
@@ -136,7 +136,7 @@ Partial Public MustInherit Class DatabaseManagerViewModel
                         End Try
 
 
-                        DisplayMessageAction(lSyncBean.SyncTable.ResolvedTableName, lSyncBean.SyncTable.TableName & lPercentMsg, lStr & " " & FormatTimeSpan(SyncSW), False)
+                        DisplayMessageAction.Invoke(lSyncBean.SyncTable.ResolvedTableName, lSyncBean.SyncTable.TableName & lPercentMsg, lStr & " " & FormatTimeSpan(SyncSW), False)
 
                     End If
 

@@ -323,6 +323,10 @@ Partial Public MustInherit Class DatabaseManagerViewModel
         End Set
     End Property
 
+    Private Function GetHelpText(ControlName As String) As String Implements IHelpPopup.GetHelpText
+        Return ""
+    End Function
+
 
     ''' <summary>
     ''' Each label is looked up by key in the current language, and the second argument is the

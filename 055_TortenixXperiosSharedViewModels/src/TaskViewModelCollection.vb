@@ -193,6 +193,21 @@ Public MustInherit Class TaskViewModelCollection
 
 	Private m_HelpPopupEnabled As Boolean
 
+	''' <summary>
+	''' Starts fully opaque; the display containers dim the task list to 0.25 while a popup is open.
+	''' </summary>
+	Private m_Opacity As Decimal = 1
+	Public Property Opacity() As Decimal Implements ITaskViewModelCollection.Opacity
+		Get
+			Return (m_Opacity)
+		End Get
+		Set
+			If ChangePropertyValue(m_Opacity, Value) Then
+				RaisePropertyChanged("Opacity")
+			End If
+		End Set
+	End Property
+
 #End Region
 
 #Region "Public Methods"
