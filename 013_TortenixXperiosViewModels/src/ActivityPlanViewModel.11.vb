@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class ActivityPlanViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "EventID_EventCode"
 

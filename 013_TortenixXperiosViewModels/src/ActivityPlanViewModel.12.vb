@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public Class ActivityPlanViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "Properties tblExamSession"
 #Region "ExamSession_ServiceType"

@@ -13,7 +13,6 @@ Imports Tortenix.Xperios.ViewModels.Automation.Processes
 
 'NOTE: The models on this portion of the partial class are not based on concept of 1 table per 1 model
 Partial Public Class ActivityPlanViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' Read-only projections of the linked exam session (ExamSession_ExamSessionLK) and group

@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ActivityPlanViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "GroupID_Department"
 

@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public Class ActivityPlanViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' These members are read-only lookups shown from the linked school and service type. Each

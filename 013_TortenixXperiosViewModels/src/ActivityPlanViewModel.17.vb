@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ActivityPlanViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "Service Type ServiceTypeCategory (Hiding, Visibility, LK Selection, Listing)"
 

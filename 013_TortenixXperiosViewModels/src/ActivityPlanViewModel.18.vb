@@ -9,7 +9,6 @@ Imports VelneNor.SDKCore
 Imports VelneNor.SDKCore.Net.Models
 
 Partial Public Class ActivityPlanViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "ServiceType (generated)"
 

@@ -10,7 +10,6 @@ Imports System.ComponentModel.DataAnnotations
 Imports System.Reflection.PortableExecutable
 
 Partial Public Class ActivityPlanViewModel
-    Inherits ListModifyItemBaseViewModel
 
 
 #Region " LK Service Type Data "

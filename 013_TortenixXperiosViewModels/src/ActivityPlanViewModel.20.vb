@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Models
 
 Partial Public Class ActivityPlanViewModel
 
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' Every ServiceType_ property in this part of the class reads one setting from the lookup

@@ -12,7 +12,6 @@ Imports Tortenix.Xperios.Models.PayrollSchemeModelModule
 Imports Tortenix.Xperios.Models.XperiosEnums
 
 Partial Public Class ActivityPlanViewModel
-    Inherits ListModifyItemBaseViewModel
     Implements iSchoolDebtor, iFinancialBase, ISchoolYearNavigationTemplate, IDraggable
 
 #Region "VSEditor"

@@ -5,7 +5,6 @@ Imports System.Text.RegularExpressions
 
 
 Partial Public Class ActivityPlanViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "Overrides"
 

@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.Client.ClientData
 Imports System.Threading
 Imports System.Threading.Tasks
 Partial Public Class ActivityPlanViewModel
-	Inherits ListModifyItemBaseViewModel
 
 #Region "Properties - User Interface"
 

@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Models
 Imports VelneNor.SDKCore
 
 Partial Public Class ActivityPlanViewModel
-    Inherits Tortenix.Xperios.ViewModels.ListModifyItemBaseViewModel
 
 
     Public Async Function UpdateLKDataAsync(ActivityPlanProxy As ActivityPlanProxy) As Task

@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public Class ActivityPlanViewModel
-	Inherits ListModifyItemBaseViewModel
 #Region "Load Pupil Lookup"
 
 	Public Async Function LoadPupilListLookupAsync(ActivityPlanYearViewModel As ActivityPlanYearViewModel) As Task(Of ServerReplyContext)

@@ -9,7 +9,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ActivityPlanViewModel
-       Inherits ListModifyItemBaseViewModel
 #Region "Start"
 
        ''' <summary>

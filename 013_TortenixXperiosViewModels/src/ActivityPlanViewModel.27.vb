@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ActivityPlanViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' Loads only the pick list named by ListLookup, and only while its property is still Nothing.

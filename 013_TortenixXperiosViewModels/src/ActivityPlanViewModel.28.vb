@@ -7,7 +7,6 @@ Imports Tortenix.Xperios.Models
 #End Region
 
 Partial Public Class ActivityPlanViewModel
-	Inherits ListModifyItemBaseViewModel
 
 
 #Region " Enums "

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Client
 
 Partial Public Class ActivityPlanViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' Visibility of the venue contact's second landline. A user-code override wins; otherwise

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports TortenixCoreEnums = Tortenix.Xperios.Core.Enums
 
 Partial Public Class ActivityPlanViewModel
-    Inherits ListModifyItemBaseViewModel
 #Region " PROPERTIES "
 #Region " tblActivityPlan-Code.txt "
 

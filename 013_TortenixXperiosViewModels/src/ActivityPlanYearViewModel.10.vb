@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ActivityPlanYearViewModel
-    Inherits ListModifyItemBaseViewModel
 
     Public Sub PrepareForEdit()
         Dim SelectedActivity As DiaryViewModel = Nothing

@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core.DataEnums
 
 Partial Public Class ActivityPlanYearViewModel
-  Inherits ListModifyItemBaseViewModel
 
   Public Sub RefreshDiaryTermSummaryViewModelList()
     If Me.DiaryItemsLoaded = True Then

@@ -8,7 +8,6 @@ Imports Tortenix.Xperios.Models.XperiosEnums
 
 
 Partial Public Class ActivityPlanYearViewModel
-  Inherits ListModifyItemBaseViewModel
 
   'We can only do anything here if we have a list that includes the DiaryModels for this ActivityPlanYear.  If not, simply ignore
   Public Function CommitDiaryChanges(ByVal DiaryModels As List(Of DiaryModel)) As ServerReplyContext

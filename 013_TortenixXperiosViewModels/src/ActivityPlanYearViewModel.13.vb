@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 Partial Public Class ActivityPlanYearViewModel
-    Inherits ListModifyItemBaseViewModel
 
     Public Overrides Async Function ProcessCommandAsync(Param As Object) As Task(Of CommandReplyContext)
         Dim processed As CommandReplyContext

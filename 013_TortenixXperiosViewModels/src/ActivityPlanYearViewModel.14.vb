@@ -9,7 +9,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.ViewModels.Schedule
 
 Partial Public Class ActivityPlanYearViewModel
-    Inherits ListModifyItemBaseViewModel
 
 
     Public Async Function LoadDiaryAsync() As Threading.Tasks.Task(Of ServerReplyContext)

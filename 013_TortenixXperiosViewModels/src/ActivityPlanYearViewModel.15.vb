@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 Partial Public Class ActivityPlanYearViewModel
-Inherits ListModifyItemBaseViewModel(Of ActivityPlanYearModel)
 
 #Region "Basic CRUD Functions"
   Public Overrides Async Function GetItemAsync(ID As Guid, Optional IncludeDependantsMask As Int32 = 0) As Task(Of ServerReplyContext)

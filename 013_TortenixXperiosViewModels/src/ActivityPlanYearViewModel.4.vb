@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public Class ActivityPlanYearViewModel
-	Inherits ListModifyItemBaseViewModel
 	''' <summary>
 	''' This partial class exposes each planned-year column as a typed value with _Label, _ToolTip
 	''' and _Visible companions, plus _Formatted for dates and money. Every value getter tries

@@ -4,7 +4,6 @@ Imports System.Linq
 Imports System.Collections.Generic
 
 Partial Public Class ActivityPlanYearViewModel
-    Inherits ListModifyItemBaseViewModel
 
     Private RefreshingDiaryTermSummaryViewModelList As Boolean = False
     Private m_CalculationRequired As Boolean = True

@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Client
 
 Partial Public Class ActivityPlanYearViewModel
-    Inherits ListModifyItemBaseViewModel
 
 
 #Region "ActivityRate_ActivityRateDsc Field Property"

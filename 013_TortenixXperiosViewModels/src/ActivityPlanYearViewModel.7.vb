@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.ViewModels.Models.Bank
 
 
 Partial Public Class ActivityPlanYearViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "Properties"
 

@@ -1,5 +1,4 @@
 Partial Public Class ActivityPlanYearViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "Overrides"
 

@@ -4,7 +4,7 @@ Imports Tortenix.Xperios.Core.DataEnums
 Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
-Public Class ActivityPlanYearViewModelCollection
+Public Partial Class ActivityPlanYearViewModelCollection
     Inherits ListBaseViewModelCollection(Of ActivityPlanYearViewModel)
 
 #Region "Constructors"

@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Models
 
 
 Partial Public Class ActivityPlanYearViewModelCollection
-    Inherits ListBaseViewModelCollection(Of ActivityPlanViewModel)
     Implements IHelpPopup, IActivityClientViewModel, IExcelViewModel
 
     ''' <summary>

@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public Class ActivityRateViewModel
-    Inherits RecordCardBaseViewModel(Of Tortenix.Xperios.Models.ActivityRateModel)
 
 #Region "Properties BandTimeEquivType "
 

@@ -7,7 +7,7 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 
-Partial Public Class ActivityRateViewModel : Inherits RecordCardBaseViewModel(Of ActivityRateModel)
+Partial Public Class ActivityRateViewModel
 
 #Region " Constructors "
 

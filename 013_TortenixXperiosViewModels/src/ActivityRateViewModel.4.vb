@@ -7,7 +7,6 @@ Imports Tortenix.Xperios.Models
 Imports SkiaSharp
 
 Partial Public Class ActivityRateViewModel
-    Inherits RecordCardBaseViewModel(Of ActivityRateModel)
 
     Public Overrides Function UserCodeCheckVisibility(PropertyName As String) As TortenixCoreEnums.CheckVisibilityEnum
         Try

@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Core
 
 Partial Public Class ActivityRateViewModel
-    Inherits RecordCardBaseViewModel(Of ActivityRateModel)
 
     Public Overrides Async Function GetItemAsync(Optional ByVal IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
         ' Stored first because LoadLinkedTablesAsync reads the mask from this property.

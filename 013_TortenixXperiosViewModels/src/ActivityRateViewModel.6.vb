@@ -6,7 +6,6 @@ Imports System.Text.Json.Serialization
 Imports VelneNor
 
 Partial Public Class ActivityRateViewModel
-    Inherits RecordCardBaseViewModel(Of ActivityRateModel)
 
     ''' <summary>
     ''' Each step runs only if the previous reply succeeded. The last reply is returned.

@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Models
 Imports SkiaSharp
 
 Partial Public Class ActivityRateViewModel
-    Inherits RecordCardBaseViewModel(Of ActivityRateModel)
 
 
 

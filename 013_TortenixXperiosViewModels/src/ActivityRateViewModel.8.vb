@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ActivityRateViewModel
-    Inherits RecordCardBaseViewModel(Of ActivityRateModel)
 
 #Region "Methods"
     Public Overrides Async Function OKToSaveAsync() As Task(Of ServerReplyContext)

@@ -8,7 +8,6 @@ Imports Tortenix.Xperios.Models
 Imports SkiaSharp
 
 Partial Public Class ExamSessionViewModel
-    Inherits RecordCardBaseViewModel(Of ExamSessionModel)
     Implements IPupilActivityParentViewModel, IActivityServiceViewModel
 
 #Region " State + Lifecycle Names"

@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class ApplicationLineViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' Each field below follows one pattern. The getter reads ItemModel, or a fixed design-time

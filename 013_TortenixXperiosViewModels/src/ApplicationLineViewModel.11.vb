@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class ApplicationLineViewModel
-    Inherits Core.ViewModels.ListModifyItemBaseViewModel
 
 #Region "Public Functions"
 

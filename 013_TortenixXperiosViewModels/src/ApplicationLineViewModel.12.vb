@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Shared.ViewModels
 
 
 Partial Public Class ApplicationLineViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "Constants"
 #End Region

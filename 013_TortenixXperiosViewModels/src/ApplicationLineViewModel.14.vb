@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.Shared.DataProxy
 Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class ApplicationLineViewModel
-  Inherits ListModifyItemBaseViewModel
   <VSEditor("tblApplicationLine", "SiblingDiscountValue")>
   Public Property SiblingDiscountValue() As Single
 

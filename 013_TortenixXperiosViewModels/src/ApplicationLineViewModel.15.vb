@@ -6,7 +6,6 @@ Imports Zendevio.ViewModels
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ApplicationLineViewModel
-    Inherits ListModifyItemBaseViewModel
 
     'Private fields for external references
 

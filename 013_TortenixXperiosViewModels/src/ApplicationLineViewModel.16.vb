@@ -6,7 +6,6 @@ Imports Tortenix.Core.ViewModels
 Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class ApplicationLineViewModel
-    Inherits Tortenix.Core.ViewModels.ListModifyItemBaseViewModel
     
 
 #Region "Declarations"

@@ -6,7 +6,6 @@ Imports Tortenix.Core.ViewModels
 Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class ApplicationLineViewModel
-    Inherits ListModifyItemBaseViewModel
 
     <VSEditorAttribute("tblActivityRate", NameOf(LKActivityRateViewModel.Archive))>
     Public ReadOnly Property ActivityRate_Archive As Boolean

@@ -3,7 +3,6 @@ Imports Tortenix.Core.ViewModels
 Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class ApplicationLineViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' Returns the current value of the AdditionalInformationXML property.

@@ -3,7 +3,6 @@ Imports Tortenix.Core
 Imports Tortenix.Core.ViewModels
 
 Partial Public Class ApplicationLineViewModel
-    Inherits Tortenix.Core.ViewModels.ListModifyItemBaseViewModel
 
     <VSEditor("tblContact", "PostCode", MaxLength:=10)>
     Public ReadOnly Property Contact1ID_PostCode As String

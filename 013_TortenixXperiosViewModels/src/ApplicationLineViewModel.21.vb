@@ -7,7 +7,6 @@ Imports Tortenix.Xperios.Shared.ViewModels
 Imports Zendevio.Models
 
 Partial Public Class ApplicationLineViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "Fields"
 

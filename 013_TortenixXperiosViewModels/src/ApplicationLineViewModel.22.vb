@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Shared.ViewModels
 Partial Public Class ApplicationLineViewModel
-   Inherits ListModifyItemBaseViewModel
 
 
 #Region "JoinLKTable: tblContact AS Contact2ID_ContactLK"

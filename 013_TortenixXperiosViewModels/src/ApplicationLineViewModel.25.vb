@@ -8,7 +8,6 @@ Imports Tortenix.Xperios.Shared.ViewModels
 
 
 Partial Public Class ApplicationLineViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' Each invoice-line column is exposed as a group of properties: the value, a caption, a

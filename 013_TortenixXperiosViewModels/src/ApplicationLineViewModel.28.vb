@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Shared.ViewModels
 Imports Zendevio.ViewModels
 
 Partial Public Class ApplicationLineViewModel
-	Inherits ListModifyItemBaseViewModel
 
 #Region "HireInformationForm_TortenixFormLK"
 #Region "User Visibility"

@@ -3,7 +3,6 @@ Imports Tortenix.Core.ViewModels
 Imports Tortenix.Xperios.Shared.ViewModels.XperiosLanguage
 
 Partial Public Class ApplicationLineViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "Copied Properties"
 #Region "PupilID"

@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.Shared.ViewModels
 Imports Zendevio.ViewModels
 
 Partial Public Class ApplicationLineViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' BeenInCare_Yes editor

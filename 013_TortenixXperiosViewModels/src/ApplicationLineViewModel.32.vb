@@ -11,7 +11,6 @@ Imports Tortenix.Xperios.Models
 Imports System.Threading
 
 Partial Public Class ApplicationLineViewModel
-    Inherits Tortenix.Core.ViewModels.ListModifyItemBaseViewModel
 
 #Region "Physical Fields"
 

@@ -7,7 +7,6 @@ Imports Tortenix.Xperios.OpenAI
 Imports Tortenix.Xperios.Shared.DataProxy
 Imports Tortenix.Xperios.Shared.ViewModels
 Partial Public Class ApplicationLineViewModel
-    Inherits ListModifyItemBaseViewModel
 
 
     Public ReadOnly Property ResourceGroup_LedgerCode_Visible As Boolean

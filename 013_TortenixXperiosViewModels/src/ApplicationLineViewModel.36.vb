@@ -9,7 +9,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class ApplicationLineViewModel
-    Inherits Core.ViewModels.ListModifyItemBaseViewModel
 
 #Region "ServiceType_OfferAcceptanceInfo"
 

@@ -12,7 +12,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports System.ComponentModel
 
 Partial Public Class ApplicationLineViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "Columns-HireID"
     ''' <summary>

@@ -11,7 +11,6 @@ Imports Tortenix.Xperios.ClientServices
 Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class ApplicationLineViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "Properties"
 

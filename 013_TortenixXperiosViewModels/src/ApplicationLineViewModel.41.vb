@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Shared.ViewModels
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ApplicationLineViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' Display text for the leave request date. A value from UserGetFormattedValue takes

@@ -15,7 +15,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.ClientServices
 
 Partial Public Class ApplicationLineViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region " Base Fields "
 

@@ -8,7 +8,6 @@ Imports Zendevio.ViewModels
 ''' A ViewModel for the Table [tblApplicationLine]
 ''' </summary>
 Partial Public Class ApplicationLineViewModel
-    Inherits ListModifyItemBaseViewModel
 
 
     Public ReadOnly Property TransferedFrom_ContactTimeEquiv_Visible() As Boolean

@@ -6,7 +6,6 @@ Imports Tortenix.Core
 Imports Microsoft.VisualStudio.Threading
 
 Partial Public Class ApplicationLineViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "LookupBases"
     ''' <summary>

@@ -3,7 +3,6 @@ Imports Tortenix.Core
 Imports Tortenix.Core.ViewModels
 
 Partial Public Class ApplicationLineViewModel
-  Inherits ListModifyItemBaseViewModel
 
 #Region "Properties"
   ''' <summary>

@@ -5,7 +5,6 @@ Imports System.Runtime.CompilerServices
 Imports Tortenix.Xperios.OpenAI
 
 Partial Public Class ApplicationLineViewModel
-    Inherits Tortenix.Core.ViewModels.ListModifyItemBaseViewModel
 
 #Region "Lookup Populator"
 

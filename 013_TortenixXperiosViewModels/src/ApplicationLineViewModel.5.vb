@@ -8,7 +8,6 @@ Imports Tortenix.Xperios.Shared.DataProxy
 Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class ApplicationLineViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "Properties based on model"
 

@@ -9,7 +9,6 @@ Imports Tortenix.Xperios.Shared.ViewModels
 #End Region
 
 Partial Public Class ApplicationLineViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "Public Properties..."
 

@@ -9,7 +9,6 @@ Imports Tortenix.Xperios.ClientServices
 Imports Tortenix.Xperios.OpenAI
 
 Partial Public Class ApplicationLineViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "DOB"
 

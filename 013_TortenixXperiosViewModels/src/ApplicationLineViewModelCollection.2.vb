@@ -5,7 +5,6 @@ Imports Tortenix.Core
 Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class ApplicationLineViewModelCollection
-    Inherits ListBaseViewModelCollection(Of ApplicationLineViewModel)
 
 
     ''' <summary>

@@ -3,7 +3,6 @@ Imports Tortenix.Core.ViewModels
 Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.DataProxy
 Partial Public Class ApplicationLineViewModelCollection
-    Inherits ListBaseViewModelCollection(Of ApplicationLineViewModel)
 
 #Region "Methods"
 

@@ -2,7 +2,6 @@ Imports Tortenix.Core
 Imports Tortenix.Core.ViewModels
 
 Partial Public Class ApplicationLineViewModelCollection
-    Inherits ListBaseViewModelCollection(Of ApplicationLineViewModel)
 
 #Region "Methods"
 

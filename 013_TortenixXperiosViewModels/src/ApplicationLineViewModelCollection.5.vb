@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class ApplicationLineViewModelCollection
-    Inherits ListBaseViewModelCollection(Of ApplicationLineViewModel)
 
     Public Async Function GetItemsByVATCodeAsync(ByVal VATCode As Guid,
                                                  Optional ByVal IncludeApplicationLineDependantsMask As Integer = 0) _

@@ -8,7 +8,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class ApplicationLineViewModelCollection
-    Inherits ListBaseViewModelCollection(Of ApplicationLineViewModel)
 
 #Region "Public Methods"
 

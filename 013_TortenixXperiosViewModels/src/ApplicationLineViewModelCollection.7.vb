@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.DataProxy
 
 
 Partial Public Class ApplicationLineViewModelCollection
-    Inherits ListBaseViewModelCollection(Of Tortenix.Xperios.ViewModels.ApplicationLineViewModel)
 
 #Region "Operations"
     Public Async Function GetItemsByAuditionTimeSlotAsync(AuditionTimeSlot As Guid, Optional IncludeApplicationLineDependantsMask As Integer = 0) As Task(Of ServerModelListReplyContext(Of ApplicationLineModel))

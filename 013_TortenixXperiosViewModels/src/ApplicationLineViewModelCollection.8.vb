@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class ApplicationLineViewModelCollection
-  Inherits ListBaseViewModelCollection(Of ApplicationLineViewModel)
 
 
 #Region " Lookups "

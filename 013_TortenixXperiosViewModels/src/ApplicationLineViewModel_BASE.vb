@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class ApplicationLineViewModel
-	Inherits ListModifyItemBaseViewModel
 
 
 	''' <summary>[TRUE]: Code forces Visible to be True, [FALSE]: Visible is False, else this Property is used.</summary>

@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class AuditionApplicantItemViewModelCollection
-    Inherits ListBaseViewModelCollection(Of AuditionApplicantItemViewModel)
 
     ''' <summary>
     ''' Loads the items for one applicant. With ClearList False the current items stay and only

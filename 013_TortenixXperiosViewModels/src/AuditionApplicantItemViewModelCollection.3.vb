@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class AuditionApplicantItemViewModelCollection
-    Inherits Tortenix.Xperios.ViewModels.ListBaseViewModelCollection(Of Tortenix.Xperios.ViewModels.AuditionApplicantItemViewModel)
 
 #Region "Data methods"
 

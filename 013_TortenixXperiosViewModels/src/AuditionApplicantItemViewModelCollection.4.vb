@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class AuditionApplicantItemViewModelCollection
-    Inherits ListBaseViewModelCollection(Of ViewModels.AuditionApplicantItemViewModel)
 
     Public Async Function GetItemAsync(ByVal ID As Guid) As Task(Of ServerReplyContext)
         Dim model As ServerModelReplyContext(Of AuditionApplicantItemModel) =

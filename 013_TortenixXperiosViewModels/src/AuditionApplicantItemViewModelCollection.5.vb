@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class AuditionApplicantItemViewModelCollection
-    Inherits ListBaseViewModelCollection(Of AuditionApplicantItemViewModel)
 
     ''' <summary>
     ''' Fetches applicants for one exam board. The other three filters use the same fetch, load and

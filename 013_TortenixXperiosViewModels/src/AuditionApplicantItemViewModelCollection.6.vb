@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class AuditionApplicantItemViewModelCollection
-    Inherits ListBaseViewModelCollection(Of AuditionApplicantItemViewModel)
 
     'List functions
     Public Async Function GetItemsByLearningDurationAsync(LearningDuration As Guid, Optional ClearList As Boolean = False) As Task(Of ServerModelListReplyContext(Of AuditionApplicantItemModel))

@@ -7,7 +7,6 @@ Imports Tortenix.Xperios.ViewModels.ViewModels.Collections
 
 
 Partial Public Class AuditionApplicantItemViewModelCollection
-    Inherits ListBaseViewModelCollection(Of AuditionApplicantItemViewModel)
 
 
     ''' <summary>

@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Core.DataEnums
 Imports Tortenix.Xperios.ViewModels.ViewModelEnums
 
 Partial Public Class AuditionApplicantItemViewModelCollection
-    Inherits Tortenix.Xperios.ViewModels.ListBaseViewModelCollection(Of AuditionApplicantItemViewModel)
 
 #Region " LOOKUPS "
 

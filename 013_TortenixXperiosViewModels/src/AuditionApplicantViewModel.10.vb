@@ -5,7 +5,6 @@ Imports VelneNor.SDK.Extensions
 
 
 Partial Public Class AuditionApplicantViewModel
-    Inherits PupilActivityViewModel
 
 #Region "LKDLInvoiceViewModel Properties"
 #Region "Property TransNo"

@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public Class AuditionApplicantViewModel
-    Inherits PupilActivityViewModel
 
     ''' <summary>
     ''' Read-only fields copied from the records this applicant links to: invoice, interest source,

@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Core.CoreEnums
 Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 Partial Public Class AuditionApplicantViewModel
-	Inherits PupilActivityViewModel
 
 
 #Region "Field Properties"

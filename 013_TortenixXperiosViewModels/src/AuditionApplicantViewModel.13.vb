@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class AuditionApplicantViewModel
-    Inherits Tortenix.Xperios.ViewModels.PupilActivityViewModel
 
 
 #Region "Property Overrides"

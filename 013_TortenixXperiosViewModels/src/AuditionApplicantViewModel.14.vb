@@ -7,8 +7,7 @@ Imports Tortenix.Xperios.Models
 ''' sometimes a _Formatted property. Every getter is recomputed on each read, nothing is cached, and
 ''' all depend on ViewMode and the user-code hooks.
 ''' </summary>
-Public Class AuditionApplicantViewModel
-    Inherits PupilActivityViewModel
+Public Partial Class AuditionApplicantViewModel
 #Region "Tables Fields"
 #Region "ConsentDate6"
     ''' <summary>

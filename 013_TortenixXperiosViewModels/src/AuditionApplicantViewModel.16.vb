@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public Class AuditionApplicantViewModel
-    Inherits PupilActivityViewModel
 
 
     Public ReadOnly Property Subsidy_FromSchoolYear_Visible As Boolean

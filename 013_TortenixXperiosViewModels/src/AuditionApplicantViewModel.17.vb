@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class AuditionApplicantViewModel
-    Inherits PupilActivityViewModel
 
     ''' <summary>
     ''' Returns an empty reply at once when the items are already loaded, so repeat calls do not

@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.DataProxy
 Partial Public Class AuditionApplicantViewModel
-Inherits PupilActivityViewModel
 
 
 #Region "Public Methods"
@@ -106,14 +105,6 @@ Inherits PupilActivityViewModel
 
 #End Region
 
-   Public Overrides Async Function LoadLookupsAsync() As Task(Of Boolean)
-      Await Me.LoadLookupListsAsync()
-
-      ' The flag is set after the lists finish loading, and the result is always True.
-      Me.LookupsLoaded = True
-
-      Return True
-   End Function
 
 #Region "Advanced Methods"
 

@@ -9,7 +9,6 @@ Imports Tortenix.Core.ViewModels.TortenixCoreEnums
 
 
 Partial Public Class AuditionApplicantViewModel
-	Inherits PupilActivityViewModel
 
 
 #Region " 'Booker' Property "

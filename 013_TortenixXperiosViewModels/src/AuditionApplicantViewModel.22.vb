@@ -5,352 +5,65 @@ Imports Tortenix.Xperios.Models
 
 Imports Tortenix.Xperios.Shared.ViewModels
 
-Partial Public Class AuditionApplicantViewModel : Inherits PupilActivityViewModel
+Partial Public Class AuditionApplicantViewModel
 
 #Region " Remission_RemissionValue UI / Format "
 
-  ''' <summary>
-  ''' Gets the <see cref="Remission_RemissionValue"/> formatted with the instructions set in <see cref="tblColumnSetting"/>.
-  ''' </summary>
-  Public ReadOnly Property Remission_RemissionValue_Formatted() As String
-    Get
-
-      Dim sFormatted As String = ""
-
-      'Check if there are any formatting instructions in the Resx Resource file
-      'eg. 'Picklist'
-
-      If UserGetFormattedValue("Remission_RemissionValue", sFormatted) = False Then
-        ' Without a configured format, the raw value is interpolated, which formats it with the
-        ' current culture.
-        sFormatted = $"{Remission_RemissionValue}"
-      End If
-
-      Return sFormatted
-    End Get
-  End Property
 
 #End Region
 
 #Region " Remission_RemissionValue Label "
 
-  ''' <summary>
-  ''' Gets the <see cref="Remission_RemissionValue"/> label which is typically used as the Grid/List header.
-  ''' </summary>
-  Public ReadOnly Property Remission_RemissionValue_Label() As String
-    Get
-      Dim sHeader As String = ""
-
-      'Check if there is a column heading 'issue' eg. @PX-34161
-      'Note: several modules use the same table, and each column in that table could hold a different heading.
-      If UserGetLabelDsc("Remission_RemissionValue", sHeader) = False Then
-        ' The per-column override is keyed by the full property name. The fallback language string
-        ' uses the bare column name, with the English text as its default.
-        sHeader = XperiosLanguage.GetLanguageString("RemissionValue", "Remission Value")
-      End If
-
-      Return sHeader
-    End Get
-  End Property
 
 #End Region
 
 #Region " Remission_RemissionValue Visible "
 
-  ''' <summary>
-  ''' Gets a visibility setting for <see cref="Remission_RemissionValue"/>.
-  ''' </summary>
-  Public ReadOnly Property Remission_RemissionValue_Visible() As Boolean
-    Get
-      ' Hidden and Visible are absolute. EditorBased depends on the view mode, and any other
-      ' result from the check hides the field.
-      Select Case UserCodeCheckVisibility("Remission_RemissionValue")
-          Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-            Return False
-          Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-            Return True
-          Case TortenixCoreEnums.CheckVisibilityEnum.EditorBased
-            Select Case ViewMode
-              Case TortenixCoreEnums.ViewModeEnum.Viewing
-                ' With EditorBased, only viewing mode hides a zero value. Every other view mode
-                ' shows the field whatever its value.
-                If Me.Remission_RemissionValue = 0 Then
-                  Return False
-                Else
-                  Return True
-                End If
-              Case Else
-                Return True
-            End Select
-        Case Else
-          Return False
-      End Select
-    End Get
-  End Property
 
 #End Region
 
 #Region " Remission_AvailableOnline Public Property (VSEditor)"
 
-  ''' <summary>
-  ''' Gets the value of the
-  ''' <see cref="tblRemission.AvailableOnline">Remission.AvailableOnline</see> property, wrapped in the
-  ''' <see cref="TortenixCoreActivity.VSEditor">Visibility management</see> code.
-  ''' </summary>
-  <VSEditor("tblRemission", "AvailableOnline")>
-  Public ReadOnly Property Remission_AvailableOnline() As Boolean
-    Get
-
-      'This value comes form the Database if the Editor is visible.
-      '  -- hides controls based on their display
-
-      'Catch Designer usage
-      If Bootstrapper.IsDesignMode Then Return CType(CStr("False"), Boolean)
-
-      Try
-        Dim LkRemissionAvailableOnline As LKRemissionViewModel = Remission_RemissionLK
-
-        If LkRemissionAvailableOnline Is Nothing Then
-
-          ' With no remission lookup the flag reads False, which cannot be told apart from a
-          ' stored False.
-          Return False
-
-        End If
-
-        Return LkRemissionAvailableOnline.AvailableOnline
-
-      Finally
-      End Try
-
-    End Get
-  End Property
 
 #End Region
 
 #Region " Remission_AvailableOnline Label "
 
-  ''' <summary>
-  ''' Gets the <see cref="tblRemission.AvailableOnline"/> label which is typically used as the Grid/List header.
-  ''' </summary>
-  Public ReadOnly Property Remission_AvailableOnline_Label() As String
-    Get
-      Dim sHeader As String = ""
-
-      'Check if there is a column heading 'issue' eg. @PX-34161
-      'Note: several modules use the same table, and each column in that table could hold a different heading.
-      If UserGetLabelDsc("Remission_AvailableOnline", sHeader) = False Then
-        sHeader = XperiosLanguage.GetLanguageString("AvailableOnline", "Available Online")
-      End If
-
-      Return sHeader
-    End Get
-  End Property
 
 #End Region
 
 #Region " Remission_AvailableOnline Visible "
 
-  ''' <summary>
-  ''' Gets a visibility setting for <see cref="tblRemission.AvailableOnline">Remission.AvailableOnline</see>.
-  ''' </summary>
-  Public ReadOnly Property Remission_AvailableOnline_Visible() As Boolean
-    Get
-      ' Both view-mode branches return True, so EditorBased shows this flag in every mode,
-      ' including when it is False.
-      Select Case UserCodeCheckVisibility("Remission_AvailableOnline")
-          Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-            Return False
-          Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-            Return True
-          Case TortenixCoreEnums.CheckVisibilityEnum.EditorBased
-            Select Case ViewMode
-              Case TortenixCoreEnums.ViewModeEnum.Viewing
-                Return True
-              Case Else
-                Return True
-            End Select
-        Case Else
-          Return False
-      End Select
-    End Get
-  End Property
 
 #End Region
 
 #Region " Remission_AvailableForSchoolsPortal Public Property (VSEditor)"
 
-  ''' <summary>
-  ''' Gets the value of the
-  ''' <see cref="tblRemission.AvailableForSchoolsPortal">Remission.AvailableForSchoolsPortal</see> property, wrapped in the
-  ''' <see cref="TortenixCoreActivity.VSEditor">Visibility management</see> code.
-  ''' </summary>
-  <VSEditor("tblRemission", "AvailableForSchoolsPortal")>
-  Public ReadOnly Property Remission_AvailableForSchoolsPortal() As Boolean
-    Get
-
-      'This value comes form the Database if the Editor is visible.
-      '  -- hides controls based on their display
-
-      'Catch Designer usage
-      If Bootstrapper.IsDesignMode Then Return CType(CStr("False"), Boolean)
-
-      Try
-        Dim LKrem As LKRemissionViewModel = Remission_RemissionLK
-
-        If LKrem Is Nothing Then
-
-          ' CType(0, Boolean) is False, so a missing lookup reads as not available for the schools
-          ' portal.
-          Return CType(0, Boolean)
-
-        End If
-
-        Return LKrem.AvailableForSchoolsPortal
-
-      Finally
-      End Try
-
-    End Get
-  End Property
 
 #End Region
 
 #Region " Remission_AvailableForSchoolsPortal Label "
 
-  ''' <summary>
-  ''' Gets the <see cref="tblRemission.AvailableForSchoolsPortal"/> label which is typically used as the Grid/List header.
-  ''' </summary>
-  Public ReadOnly Property Remission_AvailableForSchoolsPortal_Label() As String
-    Get
-      Dim sHeader As String = ""
-
-      'Check if there is a column heading 'issue' eg. @PX-34161
-      'Note: several modules use the same table, and each column in that table could hold a different heading.
-      If UserGetLabelDsc("Remission_AvailableForSchoolsPortal", sHeader) = False Then
-        sHeader = XperiosLanguage.GetLanguageString("AvailableForSchoolsPortal", "Available For Schools Portal")
-      End If
-
-      Return sHeader
-    End Get
-  End Property
 
 #End Region
 
 #Region " Remission_AvailableForSchoolsPortal Visible "
 
-  ''' <summary>
-  ''' Gets a visibility setting for <see cref="tblRemission.AvailableForSchoolsPortal">Remission.AvailableForSchoolsPortal</see>.
-  ''' </summary>
-  Public ReadOnly Property Remission_AvailableForSchoolsPortal_Visible() As Boolean
-    Get
-      ' As with AvailableOnline, EditorBased shows this field in every view mode.
-      Select Case UserCodeCheckVisibility("Remission_AvailableForSchoolsPortal")
-          Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-            Return False
-          Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-            Return True
-          Case TortenixCoreEnums.CheckVisibilityEnum.EditorBased
-            Select Case ViewMode
-              Case TortenixCoreEnums.ViewModeEnum.Viewing
-                Return True
-              Case Else
-                Return True
-            End Select
-        Case Else
-          Return False
-      End Select
-    End Get
-  End Property
 
 #End Region
 
 #Region " Remission_RequestEvidence Public Property (VSEditor)"
 
-  ''' <summary>
-  ''' Gets the value of the
-  ''' <see cref="tblRemission.RequestEvidence">Remission.RequestEvidence</see> property, wrapped in the
-  ''' <see cref="TortenixCoreActivity.VSEditor">Visibility management</see> code.
-  ''' </summary>
-  <VSEditor("tblRemission", "RequestEvidence")>
-  Public ReadOnly Property Remission_RequestEvidence() As Boolean
-    Get
-
-      'This value comes form the Database if the Editor is visible.
-      '  -- hides controls based on their display
-
-      'Catch Designer usage
-      If Bootstrapper.IsDesignMode Then Return CStr("False")
-
-      Try
-        Dim LKrem As LKRemissionViewModel = Remission_RemissionLK
-
-        If LKrem Is Nothing Then
-
-          ' Returning 0 from a Boolean property relies on Option Strict Off and converts to False.
-          ' The design-mode return above likewise turns the string "False" into False implicitly,
-          ' and enabling Option Strict would reject both.
-          Return 0
-
-        End If
-
-        Return LKrem.RequestEvidence
-
-      Finally
-      End Try
-
-    End Get
-  End Property
 
 #End Region
 
 #Region " Remission_RequestEvidence Label "
 
-  ''' <summary>
-  ''' Gets the <see cref="tblRemission.RequestEvidence"/> label which is typically used as the Grid/List header.
-  ''' </summary>
-  Public ReadOnly Property Remission_RequestEvidence_Label() As String
-    Get
-      Dim sHeader As String = ""
-
-      'Check if there is a column heading 'issue' eg. @PX-34161
-      'Note: several modules use the same table, and each column in that table could hold a different heading.
-      If UserGetLabelDsc("Remission_RequestEvidence", sHeader) = False Then
-        sHeader = XperiosLanguage.GetLanguageString("RequestEvidence", "Request Evidence")
-      End If
-
-      Return sHeader
-    End Get
-  End Property
 
 #End Region
 
 #Region " Remission_RequestEvidence Visible "
 
-  ''' <summary>
-  ''' Gets a visibility setting for <see cref="tblRemission.RequestEvidence">Remission.RequestEvidence</see>.
-  ''' </summary>
-  Public ReadOnly Property Remission_RequestEvidence_Visible() As Boolean
-    Get
-      ' EditorBased shows this field in every view mode. A False value is not hidden while
-      ' viewing.
-      Select Case UserCodeCheckVisibility("Remission_RequestEvidence")
-          Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-            Return False
-          Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-            Return True
-          Case TortenixCoreEnums.CheckVisibilityEnum.EditorBased
-            Select Case ViewMode
-              Case TortenixCoreEnums.ViewModeEnum.Viewing
-                Return True
-              Case Else
-                Return True
-            End Select
-        Case Else
-          Return False
-      End Select
-    End Get
-  End Property
 
 #End Region
 

@@ -2,7 +2,6 @@ Imports Tortenix.Core
 Imports Tortenix.Core.ViewModels
 Imports Tortenix.Xperios.Shared.ViewModels
 Partial Public Class AuditionApplicantViewModel
-    Inherits PupilActivityViewModel
 
     ''' <summary>
     ''' Each detail of the linked subsidy follows one pattern. The value comes from
@@ -277,125 +276,10 @@ Partial Public Class AuditionApplicantViewModel
             Return n
         End Get
     End Property
-    Public ReadOnly Property Subsidy_FromSchoolYear_Visible As Boolean
-        Get
-            Select Case MyBase.UserCodeCheckVisibility("Subsidy_FromSchoolYear")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Auto
-                    Select Case Me.ViewMode
-                        ' A missing subsidy reads as year 0 and is still shown, because Auto has
-                        ' no emptiness test for this field.
-                        Case Else : Return True
-                    End Select
-                Case Else : Return False
-            End Select
-        End Get
-    End Property
-    <VSEditor("tblSubsidy", "ToSchoolYear")>
-    Public ReadOnly Property Subsidy_ToSchoolYear As Byte
-        Get
-            If Bootstrapper.IsDesignMode Then Return 1 Else Return If(Subsidy_SubsidyLK?.ToSchoolYear, CByte(0))
-        End Get
-    End Property
-    Public ReadOnly Property Subsidy_ToSchoolYear_Label As String
-        Get
-            Dim n As String = ""
-            If Me.UserGetLabelDsc("Subsidy_ToSchoolYear", n) = False Then n = XperiosLanguage.GetLanguageString("ToSchoolYear", "To School Year")
-            Return n
-        End Get
-    End Property
-    Public ReadOnly Property Subsidy_ToSchoolYear_Visible As Boolean
-        Get
-            Select Case MyBase.UserCodeCheckVisibility("Subsidy_ToSchoolYear")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Auto
-                    Select Case Me.ViewMode
-                        Case Else : Return True
-                    End Select
-                Case Else : Return False
-            End Select
-        End Get
-    End Property
-    <VSEditor("tblSubsidy", "LimitToOne")>
-    Public ReadOnly Property Subsidy_LimitToOne As Boolean
-        Get
-            If Bootstrapper.IsDesignMode Then Return False Else Return If(Subsidy_SubsidyLK?.LimitToOne, False)
-        End Get
-    End Property
-    Public ReadOnly Property Subsidy_LimitToOne_Label As String
-        Get
-            Dim n As String = ""
-            If Me.UserGetLabelDsc("Subsidy_LimitToOne", n) = False Then n = XperiosLanguage.GetLanguageString("LimitToOne", "Limit To One")
-            Return n
-        End Get
-    End Property
-    Public ReadOnly Property Subsidy_LimitToOne_Visible As Boolean
-        Get
-            Select Case MyBase.UserCodeCheckVisibility("Subsidy_LimitToOne")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Auto
-                    Select Case Me.ViewMode
-                        Case Else : Return True
-                    End Select
-                Case Else : Return False
-            End Select
-        End Get
-    End Property
-    <VSEditor("tblSubsidy", "OfferApplicants")>
-    Public ReadOnly Property Subsidy_OfferApplicants As Boolean
-        Get
-            If Bootstrapper.IsDesignMode Then Return False Else Return If(Subsidy_SubsidyLK?.OfferApplicants, False)
-        End Get
-    End Property
-    Public ReadOnly Property Subsidy_OfferApplicants_Label As String
-        Get
-            Dim n As String = ""
-            If Me.UserGetLabelDsc("Subsidy_OfferApplicants", n) = False Then n = XperiosLanguage.GetLanguageString("OfferApplicants", "Offer Applicants")
-            Return n
-        End Get
-    End Property
-    Public ReadOnly Property Subsidy_OfferApplicants_Visible As Boolean
-        Get
-            Select Case MyBase.UserCodeCheckVisibility("Subsidy_OfferApplicants")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Auto
-                    Select Case Me.ViewMode
-                        Case Else : Return True
-                    End Select
-                Case Else : Return False
-            End Select
-        End Get
-    End Property
     <VSEditor("tblSubsidy", "Archive")>
     Public ReadOnly Property Subsidy_Archive As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return False Else Return If(Subsidy_SubsidyLK?.Archive, False)
-        End Get
-    End Property
-    Public ReadOnly Property Subsidy_Archive_Label As String
-        Get
-            Dim n As String = ""
-            ' The "Archive" language key is shared with VATCode_Archive_Label, so translating it
-            ' changes both captions. User overrides stay separate.
-            If Me.UserGetLabelDsc("Subsidy_Archive", n) = False Then n = XperiosLanguage.GetLanguageString("Archive", "Archive")
-            Return n
-        End Get
-    End Property
-    Public ReadOnly Property Subsidy_Archive_Visible As Boolean
-        Get
-            Select Case MyBase.UserCodeCheckVisibility("Subsidy_Archive")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Auto
-                    Select Case Me.ViewMode
-                        Case Else : Return True
-                    End Select
-                Case Else : Return False
-            End Select
         End Get
     End Property
     Public Property VATCode_VATCodeLK As LKVATCodeViewModel
@@ -472,105 +356,10 @@ Partial Public Class AuditionApplicantViewModel
         End Get
 
     End Property
-    <VSEditor("tblVATCode", "VATCodeDsc", MaxLength:=30)>
-    Public ReadOnly Property VATCode_VATCodeDsc As String
-        Get
-            ' The VATCode_ details all read through VATCode_VATCodeLK, so each access may rescan
-            ' the lookup list when the cache is stale.
-            If Bootstrapper.IsDesignMode Then Return "(VATCodeDsc Value)" Else Return VATCode_VATCodeLK?.VATCodeDsc
-        End Get
-    End Property
-    Public ReadOnly Property VATCode_VATCodeDsc_Label As String
-        Get
-            Dim n As String = ""
-            ' The translation key drops the "VATCode_" prefix, while the user override key keeps
-            ' it.
-            If Me.UserGetLabelDsc("VATCode_VATCodeDsc", n) = False Then n = XperiosLanguage.GetLanguageString("VATCodeDsc", "VATCode")
-            Return n
-        End Get
-    End Property
-    Public ReadOnly Property VATCode_VATCodeDsc_Visible As Boolean
-        Get
-            Select Case MyBase.UserCodeCheckVisibility("VATCode_VATCodeDsc")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Auto
-                    Select Case Me.ViewMode
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.None : If VATCode_VATCodeDsc = "" Then Return False Else Return True
-                        Case Else : Return True
-                    End Select
-                Case Else : Return False
-            End Select
-        End Get
-    End Property
-    <VSEditor("tblVATCode", "VATRate")>
-    Public ReadOnly Property VATCode_VATRate As Single
-        Get
-            If Bootstrapper.IsDesignMode Then Return 1.0F Else Return If(VATCode_VATCodeLK?.VATRate, 0.0F)
-        End Get
-    End Property
-    Public ReadOnly Property VATCode_VATRate_Formatted As String
-        Get
-            Dim n As String = ""
-            ' Formatted with the current culture like the subsidy value. A rate of 20 renders as
-            ' "20" with no percent sign, and a missing VAT code renders as "0".
-            If Me.UserGetFormattedValue("VATCode_VATRate", n) = False Then n = String.Format("{0}", VATCode_VATRate)
-            Return n
-        End Get
-    End Property
-    Public ReadOnly Property VATCode_VATRate_Label As String
-        Get
-            Dim n As String = ""
-            If Me.UserGetLabelDsc("VATCode_VATRate", n) = False Then n = XperiosLanguage.GetLanguageString("VATRate", "VATRate")
-            Return n
-        End Get
-    End Property
-    Public ReadOnly Property VATCode_VATRate_Visible As Boolean
-        Get
-            Select Case MyBase.UserCodeCheckVisibility("VATCode_VATRate")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Auto
-                    Select Case Me.ViewMode
-                        ' As with the subsidy value, a 0% rate is indistinguishable from having no
-                        ' VAT code and is hidden in view mode None.
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.None : If VATCode_VATRate = Nothing Then Return False Else Return True
-                        Case Else : Return True
-                    End Select
-                Case Else : Return False
-            End Select
-        End Get
-    End Property
     <VSEditor("tblVATCode", "Archive")>
     Public ReadOnly Property VATCode_Archive As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return False Else Return If(VATCode_VATCodeLK?.Archive, False)
-        End Get
-    End Property
-    Public ReadOnly Property VATCode_Archive_Label As String
-        Get
-            Dim n As String = ""
-            If Me.UserGetLabelDsc("VATCode_Archive", n) = False Then n = XperiosLanguage.GetLanguageString("Archive", "Archive")
-            Return n
-        End Get
-    End Property
-    Public ReadOnly Property VATCode_Archive_Visible As Boolean
-        Get
-            Select Case MyBase.UserCodeCheckVisibility("VATCode_Archive")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Auto
-                    Select Case Me.ViewMode
-                        Case Else : Return True
-                    End Select
-                Case Else : Return False
-            End Select
-        End Get
-    End Property
-    Public ReadOnly Property Subjects_Header As String
-        Get
-            ' Section headers have no user override; only the language lookup applies.
-            Return XperiosLanguage.GetLanguageString("Subjects_Header", "Subjects")
         End Get
     End Property
     Public ReadOnly Property Evidence_Header As String

@@ -5,65 +5,16 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class AuditionApplicantViewModel
-Inherits PupilActivityViewModel
 
 #Region " Properties "
 
-    Public Property AuditionDetails_Expanded As Boolean
-        Get
-            Return m_AuditionDetails_Expanded
-        End Get
-        Set(ByVal value As Boolean)
-            ' ChangePropertyValue returns True only when the value actually changes, so re-setting
-            ' True does not start a second load.
-            If ChangePropertyValue(m_AuditionDetails_Expanded, value) Then
-                RaisePropertyChanged("AuditionDetails_Expanded")
-                If value = True Then
-                    ' Details load only on expanding, on a background task, so the setter returns
-                    ' at once.
-                    Task.Run(AddressOf LoadAuditionDetailsAsync)
-                End If
-            End If
-        End Set
-    End Property
 
 #End Region
 
 #Region " PupilActivity Overrides "
 
-    Public Overrides Property ServiceType As Guid
-        Get
-            ' In the designer there is no lookup data, so an empty Guid is returned.
-            If Bootstrapper.IsDesignMode Then
-                Return Guid.Empty
-            Else
-                If LKPupilActivityViewModel IsNot Nothing Then
-                    Return LKPupilActivityViewModel.GetValue(Of Guid)("ServiceType")
-                Else
-                    Return Audition_ServiceType
-                End If
-            End If
-        End Get
-        Set(value As Guid)
-            Throw New Exception("Setting ServiceType Not Implemented")
-        End Set
-    End Property
 
-    Protected Friend Overrides ReadOnly Property LKServiceTypeViewModel As LKServiceTypeViewModel
-        Get
-            Return ServiceType_ServiceTypeLK
-        End Get
-    End Property
 
-    Public Overrides Property StartDate As Date?
-        Get
-            ' The start date of an application is its application date.
-            Return ApplicationDateTime
-        End Get
-        Set(value As Date?)
-
-        End Set
-    End Property
 
     Public Overrides ReadOnly Property ActivityDate As Date
         Get
@@ -100,53 +51,9 @@ Inherits PupilActivityViewModel
         End Get
     End Property
 
-    Public Overrides ReadOnly Property ActivityDsc As String
-        Get
-            ' ParentCollection must be set before this is read; under an audition parent, the
-            ' parent's description wins over the lookup.
-            If ParentCollection.ParentViewModelIsAudition Then
-                Return DirectCast(ParentCollection.ParentViewModel, AuditionViewModel).AuditionDsc
-            Else
-                If LKAuditionApplicantViewModel Is Nothing Then
-                    Return Audition_DisplayName
-                Else
-                    Return LKAuditionApplicantViewModel.AuditionDsc
-                End If
-            End If
-        End Get
-    End Property
 
-    Public Overrides Property AcademicYear As Guid?
-        Get
-            ' Under an event parent, the audition's own academic year is used even when a lookup
-            ' row exists.
-            If ParentCollection.ParentViewModelIsEvent Then
-                Return Audition_AcademicYear
-            Else
-                If LKAuditionApplicantViewModel Is Nothing Then
-                    Return Audition_AcademicYear
-                Else
-                    Return LKAuditionApplicantViewModel.AcademicYear
-                End If
-            End If
-        End Get
-        Set(value As Guid?)
 
-        End Set
-    End Property
 
-    Public ReadOnly Property Name_Label As String
-        Get
-            Return XperiosLanguage.GetLanguageString("Name_Label", "Name")
-        End Get
-    End Property
-
-    Public ReadOnly Property PupilDetailsHeader_Label As String
-        Get
-            ' The language key differs from the property name.
-            Return XperiosLanguage.GetLanguageString("PupilDetails_Label", "Pupil Details")
-        End Get
-    End Property
 
     Public Overrides ReadOnly Property StatusIconColor As TortenixCoreEnums.StandardColoursEnum
         Get
@@ -248,46 +155,7 @@ Inherits PupilActivityViewModel
         ParentUpdateableViewModel.RefreshToolBar(True)
     End Sub
 
-    ''' <summary>
-    ''' Returning True supplies the caption; False leaves the default caption in place.
-    ''' </summary>
-    Public Overrides Function UserGetLabelDsc(PropertyName As String, ByRef FormattedValue As String) As Boolean
-        Select Case PropertyName
-            Case "DiscountCodeAmt"
-                FormattedValue = DiscountCodeID_DiscountCodeDsc
-                Return True
-            Case "Study1_ExamDate"
-                FormattedValue = "Exam Date"
-                Return True
-            Case "Study1_Months", "Study2_Months"
-                FormattedValue = "Years/Months"
-                Return True
-            Case "Study1_ExamGrade", "Study2_ExamGrade"
-                FormattedValue = "Exam Grade"
-                Return True
-            Case "Study1_CurrentTeacherName", "Study2_CurrentTeacherName"
-                FormattedValue = "Current Teacher"
-                Return True
-            Case "Study1_CurrentlyLearningAt", "Study2_CurrentlyLearningAt"
-                FormattedValue = "Currently Learning at"
-                Return True
-            Case "Study1_EstimatedCurrentGrade", "Study2_EstimatedCurrentGrade"
-                FormattedValue = "Current Estimated Grade"
-                Return True
-            Case Else
-                Return False
-        End Select
-    End Function
 
-    ''' <summary>
-    ''' Always False, so every property keeps its default formatting.
-    ''' </summary>
-    Public Overrides Function UserGetFormattedValue(propertyName As String, ByRef FormattedValue As String) As Boolean
-        Select Case propertyName
-            Case Else
-                Return False
-        End Select
-    End Function
 
     ''' <summary>
     ''' C and M are left out of the filtered list.
@@ -300,11 +168,6 @@ Inherits PupilActivityViewModel
 
 #Region " Modified Logic "
 
-    Public Overrides Sub PropertyModified(Of P)(PropertyName As String, OldValue As P, Optional SetModified As Boolean = True)
-        ' The base runs first so the calculation check sees the property already marked modified.
-        MyBase.PropertyModified(PropertyName, OldValue, SetModified)
-        CheckCalculationRequired(PropertyName)
-    End Sub
 
 #End Region
 
@@ -361,12 +224,6 @@ Inherits PupilActivityViewModel
     End Property
     Private m_ServiceType_ServiceTypeLK As LKServiceTypeViewModel
 
-    Protected Friend Overrides ReadOnly Property ServiceTypeCategory As ServiceTypeModel.ServiceTypeCategoryEnum
-        Get
-            ' Applicants always belong to the auditions and events category.
-            Return ServiceTypeModel.ServiceTypeCategoryEnum.AuditionsEvents
-        End Get
-    End Property
 
 #End Region
 

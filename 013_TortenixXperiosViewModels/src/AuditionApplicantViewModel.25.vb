@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class AuditionApplicantViewModel
-  Inherits PupilActivityViewModel
 
   ''' <summary>
   ''' Async Sub cannot be awaited, so the caller goes on before the lookup arrives. The result is
@@ -93,7 +92,6 @@ Partial Public Class AuditionApplicantViewModel
     Return New ServerReplyContext
   End Function
 
-  Public Property AuditionApplicantItemViewModelCollection As AuditionApplicantItemViewModelCollection
 
   Public Overrides Async Function LoadAsync() As Task(Of ServerReplyContext)
     ' A failure here skips the lookups and the item collection entirely.

@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class AuditionApplicantViewModel
-    Inherits PupilActivityViewModel
 
 #Region "Methods"
     Public Async Function LoadAuditionEvidenceAsync() As Task(Of ServerReplyContext)
@@ -31,9 +30,6 @@ Partial Public Class AuditionApplicantViewModel
         Return New ServerReplyContext()
     End Function
 
-    Public Async Function GetItemAsync(dependantsMask As Integer) As Task(Of ServerReplyContext)
-        Return Await GetItemAsync(AuditionApplicant, dependantsMask)
-    End Function
 
     ''' <summary>
     ''' Bit 1 of dependantsMask loads the items and bit 2 the time slots. For example, 3 loads both
@@ -73,32 +69,6 @@ Partial Public Class AuditionApplicantViewModel
         Return applicantReply.ToServerReplyContext()
     End Function
 
-    Public Async Function LoadLinkedTablesAsync() As Task(Of ServerReplyContext)
-        If (IncludeDependantsMask And 1) <> 0 Then
-            Await AuditionApplicantItemViewModelCollection.LoadLookupsAsync()
-            Await AuditionApplicantItemViewModelCollection.InitialiseDataloadAsync()
-            Using itemsReply As ServerModelListReplyContext(Of AuditionApplicantItemModel) = Await AuditionApplicantItemViewModelCollection.GetItemsByAuditionApplicantAsync(AuditionApplicant)
-                If Not itemsReply.Success Then
-                    DisplayErrorMessage("Get child AuditionApplicantItem records", itemsReply.ErrorContext, Nothing)
-                    ' Returning here also skips the time-slot load.
-                    Return itemsReply.ToServerReplyContext()
-                End If
-                ItemModel.AuditionApplicantItemModels = itemsReply.ModelList
-            End Using
-        End If
-        If (IncludeDependantsMask And 2) <> 0 Then
-            Await AuditionApplicantTimeSlotViewModelCollection.LoadLookupsAsync()
-            Await AuditionApplicantTimeSlotViewModelCollection.InitialiseDataloadAsync()
-            Using timeSlotsReply As ServerModelListReplyContext(Of AuditionApplicantTimeSlotModel) = Await AuditionApplicantTimeSlotViewModelCollection.GetItemsByAuditionApplicantAsync(AuditionApplicant)
-                If Not timeSlotsReply.Success Then
-                    DisplayErrorMessage("Get child AuditionApplicantTimeSlot records", timeSlotsReply.ErrorContext, Nothing)
-                    Return timeSlotsReply.ToServerReplyContext()
-                End If
-                ItemModel.AuditionApplicantTimeSlotModels = timeSlotsReply.ModelList
-            End Using
-        End If
-        Return Await Task.FromResult(New ServerReplyContext())
-    End Function
 
     Public Async Function AfterGetItemAsync() As Task(Of ServerReplyContext)
         ' Relies on LoadLinkedTablesAsync having filled these lists first.

@@ -13,13 +13,8 @@ Imports Zendevio.ViewModels
 ''' <summary>
 ''' Represents the view model for an audition applicant.
 ''' </summary>
-Public Class AuditionApplicantViewModel
-    Inherits PupilActivityViewModel
+Public Partial Class AuditionApplicantViewModel
 
-    Public Async Function LoadLKAuditionApplicantItemsAsync() As Task
-        Await Me.LoadLKItemsDataInternalAsync(Of Tortenix.Xperios.Models.LK_AuditionApplicant,
-                                                  Zendevio.Models.LK_AuditionApplicantDL)(rctx:=Nothing)
-    End Function
 
 #Region "Implementation of VisualObjectViewModel: Sidebar-Related"
 

@@ -9,8 +9,7 @@ Imports Tortenix.Core
 ''' Nothing. Design mode returns fixed placeholders before any of these. Every field also has a
 ''' label, a tooltip and a visibility rule, each of which user hooks can override.
 ''' </summary>
-Public Class AuditionApplicantViewModel
-    Inherits Tortenix.Xperios.ViewModels.PupilActivityViewModel
+Public Partial Class AuditionApplicantViewModel
 
 
     ''' <summary>

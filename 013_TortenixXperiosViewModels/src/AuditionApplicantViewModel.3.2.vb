@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Core
 
 Partial Public Class AuditionApplicantViewModel
-    Inherits PupilActivityViewModel
 
 
 #Region "Lk tblAuditionTimeSlot AuditionTimeSlotLK - Audition_AuditionTimeSlot"
@@ -510,14 +509,6 @@ Partial Public Class AuditionApplicantViewModel
 
 #Region "Lk tblContact Booker_ContactLK - Work Functions"
 
-    ''' <summary>
-    ''' This only forwards to Booker_ContactLKVM.EnsureLoadedAsync. Any exception from that call
-    ''' surfaces through the returned task when the caller awaits it. The Booker_ getters below read
-    ''' Booker_ContactLK and fall back to Nothing or False while it is unset.
-    ''' </summary>
-    Public Async Function EnsureBooker_ContactLKLoadedAsync() As Task
-        Await Me.Booker_ContactLKVM.EnsureLoadedAsync()
-    End Function
 
 #End Region
 

@@ -2,46 +2,12 @@ Imports Tortenix.Core.ViewModels
 Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class AuditionApplicantViewModel
-	Inherits PupilActivityViewModel
 
 
 #Region " Generated Code "
 
 #Region " Debtor "
 
-	''' <summary>
-	''' Reads go through the base class, while the setter writes straight to ItemModel.Debtor.
-	''' </summary>
-	Public Overrides Property Debtor As Guid?
-		Get
-			Return MyBase.Debtor
-		End Get
-		Set(ByVal value As Guid?)
-			' Without an ItemModel the assignment is dropped. Reads then come from
-			' LKAuditionApplicantViewModel, or are Nothing when that is absent too.
-			If ItemModel IsNot Nothing Then
-				' The old value is read before ChangePropertyValue writes the new one, so
-				' PropertyModified receives the value the field held before this assignment.
-				Dim OldValue As Guid? = ItemModel.Debtor		'Store Old Value
-				' A change raises PropertyChanged for the value, its visibility and its lookup so
-				' bound controls refresh together.
-				Dim Changed As Boolean = Me.ChangePropertyValue(ItemModel.Debtor, value, "Debtor") 'Make the Change						
-				If Changed = True Then
-					RaisePropertyChanged("Debtor")
-					RaisePropertyChanged("Debtor_Visible")
-					RaisePropertyChanged("Debtor_DebtorLK")
-				End If
-				' The model, the parent collection and the view model are marked modified, and
-				' PropertyModified fires, on every assignment. This happens even when
-				' ChangePropertyValue reports no change, so writing back the current value still
-				' flags the record as edited.
-				ItemModel.MarkAsModified()										'Mark the Model as Modified
-				If Me.Attached = True Then ParentCollection.Modified = True		'Mark the Parent Model as Modified
-				Me.Modified = True												'Mark the View Model as Modified
-				Me.PropertyModified("Debtor", OldValue, True)					'Fire the 'Property Modified' Event		
-			End If
-		End Set
-	End Property
 
 	Public Overrides ReadOnly Property Debtor_Label As String
 		Get

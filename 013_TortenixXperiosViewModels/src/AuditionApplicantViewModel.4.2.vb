@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public Class AuditionApplicantViewModel
-    Inherits PupilActivityViewModel
 
 #Region "Booker_Mobile1"
 

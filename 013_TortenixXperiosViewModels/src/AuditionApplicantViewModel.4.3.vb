@@ -8,7 +8,6 @@ Imports System.ComponentModel
 Imports System.Threading
 
 Partial Public Class AuditionApplicantViewModel
-    Inherits PupilActivityViewModel
 
     '***************************** -PROPERTIES- *******************************************
 
@@ -441,45 +440,7 @@ Partial Public Class AuditionApplicantViewModel
 
 #Region "LeaveReasonInfo"
 
-    Public Overrides Property LeaveReasonInfo As String
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return "(LeaveReasonInfo Value)"
-            ElseIf ItemModel IsNot Nothing Then
-                Return ItemModel.LeaveReasonInfo
-            ElseIf LKAuditionApplicantViewModel IsNot Nothing Then
-                Return LKAuditionApplicantViewModel.GetValue(Of String)("LeaveReasonInfo")
-            Else
-                Return Nothing
-            End If
-        End Get
-        Set(value As String)
-            ' A Nothing value is ignored, so this text can be cleared to "" but never back to
-            ' Nothing. Writes are also dropped when there is no ItemModel.
-            If value IsNot Nothing AndAlso ItemModel IsNot Nothing Then
-                Dim oldValue As String = ItemModel.LeaveReasonInfo
-                If ChangePropertyValue(Of String)(ItemModel.LeaveReasonInfo, value, "LeaveReasonInfo") Then
-                    RaisePropertyChanged("LeaveReasonInfo")
-                End If
-                ItemModel.MarkAsModified()
-                If Attached Then
-                    ParentCollection.Modified = True
-                End If
-                Modified = True
-                PropertyModified(Of String)("LeaveReasonInfo", oldValue, True)
-            End If
-        End Set
-    End Property
 
-    Public Overrides ReadOnly Property LeaveReasonInfo_Label As String
-        Get
-            Dim labelText As String = ""
-            If Not UserGetLabelDsc("LeaveReasonInfo", labelText) Then
-                labelText = XperiosLanguage.GetLanguageString("LeaveReasonInfo", "Leave Reason Info")
-            End If
-            Return labelText
-        End Get
-    End Property
 
     Public Overrides ReadOnly Property LeaveReasonInfo_Visible As Boolean
         Get
@@ -507,15 +468,6 @@ Partial Public Class AuditionApplicantViewModel
         End Get
     End Property
 
-    Public Overrides ReadOnly Property LeaveReasonInfo_ToolTip As String
-        Get
-            Dim tip As String = UserDefinedToolTip("LeaveReasonInfo")
-            If tip = "" Then
-                tip = ""
-            End If
-            Return tip
-        End Get
-    End Property
 
 #End Region
 
@@ -538,53 +490,7 @@ Partial Public Class AuditionApplicantViewModel
         End Get
     End Property
 
-    Public Overrides Property LeaveRequestDate As DateTime?
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return CDate("01-Jan-2000")
-            ElseIf ItemModel IsNot Nothing Then
-                If ItemModel.LeaveRequestDate.HasValue Then
-                    Return ItemModel.LeaveRequestDate
-                Else
-                    Return Nothing
-                End If
-            ElseIf LKAuditionApplicantViewModel IsNot Nothing Then
-                Return LKAuditionApplicantViewModel.GetValue(Of DateTime?)("LeaveRequestDate")
-            Else
-                Return Nothing
-            End If
-        End Get
-        Set(value As DateTime?)
-            If ItemModel IsNot Nothing Then
-                Dim oldValue As DateTime? = ItemModel.LeaveRequestDate
-                ' The notifications are raised only when ChangePropertyValue reports a change,
-                ' but the modified flags below are set either way.
-                If ChangePropertyValue(Of DateTime?)(ItemModel.LeaveRequestDate, value, "LeaveRequestDate") Then
-                    RaisePropertyChanged("LeaveRequestDate")
-                    ' The formatted date and the View-mode visibility both depend on the date,
-                    ' so they are refreshed only when the value actually changes.
-                    RaisePropertyChanged("LeaveRequestDate_Formatted")
-                    RaisePropertyChanged("LeaveRequestDate_Visible")
-                End If
-                ItemModel.MarkAsModified()
-                If Attached Then
-                    ParentCollection.Modified = True
-                End If
-                Modified = True
-                PropertyModified(Of DateTime?)("LeaveRequestDate", oldValue, True)
-            End If
-        End Set
-    End Property
 
-    Public Overrides ReadOnly Property LeaveRequestDate_Label As String
-        Get
-            Dim labelText As String = ""
-            If Not UserGetLabelDsc("LeaveRequestDate", labelText) Then
-                labelText = XperiosLanguage.GetLanguageString("LeaveRequestDate", "Leave Request Date")
-            End If
-            Return labelText
-        End Get
-    End Property
 
     Public Overrides Property LeaveRequestDate_IsChecked As Boolean
         Get
@@ -628,61 +534,12 @@ Partial Public Class AuditionApplicantViewModel
         End Get
     End Property
 
-    Public Overrides ReadOnly Property LeaveRequestDate_ToolTip As String
-        Get
-            Dim tip As String = UserDefinedToolTip("LeaveRequestDate")
-            If tip = "" Then
-                ' With no user tooltip, whether Nothing or empty, the language entry is used,
-                ' and its default is an empty string.
-                tip = XperiosLanguage.GetLanguageString("LeaveRequestDate_ToolTip", "")
-            End If
-            Return tip
-        End Get
-    End Property
 
 #End Region
 
 #Region "LeaveRequestInfo"
 
-    Public Overrides Property LeaveRequestInfo As String
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return "(LeaveRequestInfo Value)"
-            ElseIf ItemModel IsNot Nothing Then
-                Return ItemModel.LeaveRequestInfo
-            ElseIf LKAuditionApplicantViewModel IsNot Nothing Then
-                Return LKAuditionApplicantViewModel.GetValue(Of String)("LeaveRequestInfo")
-            Else
-                Return Nothing
-            End If
-        End Get
-        Set(value As String)
-            ' A Nothing value is ignored, so the request text can only be cleared to "".
-            ' Without an ItemModel, nothing is written.
-            If value IsNot Nothing AndAlso ItemModel IsNot Nothing Then
-                Dim oldValue As String = ItemModel.LeaveRequestInfo
-                If ChangePropertyValue(Of String)(ItemModel.LeaveRequestInfo, value, "LeaveRequestInfo") Then
-                    RaisePropertyChanged("LeaveRequestInfo")
-                End If
-                ItemModel.MarkAsModified()
-                If Attached Then
-                    ParentCollection.Modified = True
-                End If
-                Modified = True
-                PropertyModified(Of String)("LeaveRequestInfo", oldValue, True)
-            End If
-        End Set
-    End Property
 
-    Public Overrides ReadOnly Property LeaveRequestInfo_Label As String
-        Get
-            Dim labelText As String = ""
-            If Not UserGetLabelDsc("LeaveRequestInfo", labelText) Then
-                labelText = XperiosLanguage.GetLanguageString("LeaveRequestInfo", "Leave Request Info")
-            End If
-            Return labelText
-        End Get
-    End Property
 
     Public Overrides ReadOnly Property LeaveRequestInfo_Visible As Boolean
         Get
@@ -709,15 +566,6 @@ Partial Public Class AuditionApplicantViewModel
         End Get
     End Property
 
-    Public Overrides ReadOnly Property LeaveRequestInfo_ToolTip As String
-        Get
-            Dim tip As String = UserDefinedToolTip("LeaveRequestInfo")
-            If tip = "" Then
-                tip = ""
-            End If
-            Return tip
-        End Get
-    End Property
 
 #End Region
 

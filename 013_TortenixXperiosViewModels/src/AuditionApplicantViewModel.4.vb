@@ -3,9 +3,7 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class AuditionApplicantViewModel
-    Inherits PupilActivityViewModel
     Private m_AuditionDetails_Expanded As Boolean = False
-    Public Property AuditionApplicantItemViewModelCollection As AuditionApplicantItemViewModelCollection
     Private AuditionItemsLoaded As Boolean = False
     Public Property CurrentAuditionApplicantItemViewModel() As AuditionApplicantItemViewModel
         Get
@@ -69,18 +67,6 @@ Partial Public Class AuditionApplicantViewModel
         AuditionApplicantTimeSlotViewModelCollection = New AuditionApplicantTimeSlotViewModelCollection(RootViewModel, Me, True)
         Me.InitialiseViewModel()
     End Sub
-    ''' <summary>
-    ''' A load happens only when the load status is Unknown. Any other status returns Nothing, and
-    ''' so does a load that yields no reply, so Nothing does not tell the caller which case
-    ''' occurred.
-    ''' </summary>
-    Public Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
-        If ItemLoadedStatus = TortenixCoreEnums.ItemLoadStatusEnum.Unknown Then
-            Return Await GetItemAsync()
-        Else
-            Return Nothing
-        End If
-    End Function
     Public Overrides Async Function GetItemAsync(Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
         Dim ServerReplyContext As ServerReplyContext
         ServerReplyContext = Await RunLoadSingleItemAsync()

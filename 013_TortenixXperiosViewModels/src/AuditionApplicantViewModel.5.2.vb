@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Core.TortenixCoreEnums
 
 Partial Public Class AuditionApplicantViewModel
-  Inherits PupilActivityViewModel
 
 #Region "Booker"
 #Region "Partners"
@@ -970,82 +969,11 @@ Partial Public Class AuditionApplicantViewModel
     End Get
   End Property
 
-  ''' <summary>
-  ''' Returns the value of Debtor_DebtorLK.DebtAllowanceDate supporting UserCode overrides.
-  ''' </summary>
-  <VSEditor("tblDebtor", "DebtAllowanceDate")>
-  Public ReadOnly Property Debtor_DebtAllowanceDate As Date?
-    Get
-      ' Design-time placeholder, converted to a Date on return, so designers show a sample
-      ' without a loaded debtor.
-      If Bootstrapper.IsDesignMode Then Return "01-Jan-2000"
-      Return Debtor_DebtorLK?.DebtAllowanceDate
-    End Get
-  End Property
 
-  Public ReadOnly Property Debtor_DebtAllowanceDate_Formatted As String
-    Get
-      Dim formatted As String = ""
-      If UserGetFormattedValue("Debtor_DebtAllowanceDate", formatted) Then Return formatted
-      If Debtor_DebtAllowanceDate Is Nothing Then Return formatted
-      ' Uses the same culture-dependent dd-MMM-yy format as Booker_AnonymisedDate_Formatted.
-      Return String.Format(Thread.CurrentThread.CurrentUICulture, "{0:dd-MMM-yy}", Debtor_DebtAllowanceDate)
-    End Get
-  End Property
 
-  Public ReadOnly Property Debtor_DebtAllowanceDate_Label As String
-    Get
-      Dim dsclbl As String = ""
-      If UserGetLabelDsc("Debtor_DebtAllowanceDate", dsclbl) Then Return dsclbl
-      Return XperiosLanguage.GetLanguageString("DebtAllowanceDate", "Debt Allowance Date")
-    End Get
-  End Property
 
-  Public ReadOnly Property Debtor_DebtAllowanceDate_Visible As Boolean
-    Get
-      Dim visEnum As CheckVisibilityEnum = UserCodeCheckVisibility("Debtor_DebtAllowanceDate")
-      Select Case visEnum
-        Case CheckVisibilityEnum.Hide
-          Return False
-        Case CheckVisibilityEnum.Show
-          Return True
-        Case CheckVisibilityEnum.Notspecified
-          If Me.ViewMode = CaptureType.View Then
-            ' In View mode a missing allowance date is hidden. Other modes show it so it can be
-            ' filled in.
-            If Debtor_DebtAllowanceDate Is Nothing Then
-              Return False
-            Else
-              Return True
-            End If
-          Else
-            Return True
-          End If
-        Case Else
-          Return False
-      End Select
-    End Get
-  End Property
 
-  ''' <summary>
-  ''' Returns the value of Debtor_DebtorLK.DebtAllowanceNotes supporting UserCode overrides.
-  ''' </summary>
-  <VSEditor("tblDebtor", "DebtAllowanceNotes", MaxLength:=4000)>
-  Public ReadOnly Property Debtor_DebtAllowanceNotes As String
-    Get
-      ' Design-time placeholder, so designers show sample text without a loaded debtor.
-      If Bootstrapper.IsDesignMode Then Return "(DebtAllowanceNotes Value)"
-      Return Debtor_DebtorLK?.DebtAllowanceNotes
-    End Get
-  End Property
 
-  Public ReadOnly Property Debtor_DebtAllowanceNotes_Label As String
-    Get
-      Dim dsclbl As String = ""
-      If UserGetLabelDsc("Debtor_DebtAllowanceNotes", dsclbl) Then Return dsclbl
-      Return XperiosLanguage.GetLanguageString("DebtAllowanceNotes", "Debt Allowance Notes")
-    End Get
-  End Property
 
 #End Region 'Debtor
 

@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class AuditionApplicantViewModel
-    Inherits PupilActivityViewModel
 
 #Region "Properties"
 
@@ -251,44 +250,7 @@ Partial Public Class AuditionApplicantViewModel
         End Get
     End Property
 
-    Public Overrides Property Narrative As String
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return "(Narrative Value)"
-            ElseIf Me.ItemModel IsNot Nothing Then
-                Return Me.ItemModel.Narrative
-            ElseIf Me.LKAuditionApplicantViewModel IsNot Nothing Then
-                Return Me.LKAuditionApplicantViewModel.GetValue(Of String)("Narrative")
-            End If
-            Return Nothing
-        End Get
-        Set(value As String)
-            If value Is Nothing OrElse Me.ItemModel Is Nothing Then Return
-            Dim changed As Boolean
-            Dim oldValue As String = Me.ItemModel.Narrative
-            changed = Me.ChangePropertyValue(Of String)(Me.ItemModel.Narrative, value, "Narrative")
 
-            If (changed) Then
-                RaisePropertyChanged("Narrative")
-            End If
-            Me.ItemModel.MarkAsModified()
-
-            'If a child view model propagates the Modified state to the parent collection
-            If (Me.Attached) Then Me.ParentCollection.Modified = True
-
-            Me.Modified = True
-            Me.PropertyModified(Of String)("Narrative", oldValue, True)
-
-        End Set
-    End Property
-
-    Public Overrides ReadOnly Property Narrative_Label As String
-        Get
-            Dim UserCodeLabel As String = ""
-            If UserGetLabelDsc("Narrative", UserCodeLabel) = False Then UserCodeLabel = XperiosLanguage.GetLanguageString("Narrative", "Narrative")
-            Return UserCodeLabel
-        End Get
-    End Property
 
     Public Overrides ReadOnly Property Narrative_Visible As Boolean
         Get
@@ -310,59 +272,8 @@ Partial Public Class AuditionApplicantViewModel
         End Get
     End Property
 
-    Public Overrides ReadOnly Property Narrative_ToolTip As String
-        Get
-            Dim UserTooltip As String = MyBase.UserDefinedToolTip("Narrative")
-            If UserTooltip = "" Then UserTooltip = ""
-            Return UserTooltip
-        End Get
-    End Property
 
-    Public Overrides Property PupilID As Guid?
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            ElseIf Me.ItemModel IsNot Nothing Then
-                If Me.ItemModel.PupilID Is Nothing Then Return Nothing
-                Return Me.ItemModel.PupilID
-            ElseIf Me.LKAuditionApplicantViewModel IsNot Nothing Then
-                Return Me.LKAuditionApplicantViewModel.GetValue(Of Guid?)("PupilID")
-            End If
-            Return Nothing
-        End Get
-        Set(value As Guid?)
-            If Me.ItemModel Is Nothing Then Return
-            Dim changed As Boolean
-            Dim oldValue As Guid? = Me.ItemModel.PupilID
-            ' Unlike the string setters, Nothing is accepted here, which is how unchecking
-            ' PupilID_IsChecked clears the pupil.
-            changed = Me.ChangePropertyValue(Of Guid?)(Me.ItemModel.PupilID, value, "PupilID")
 
-            If (changed) Then
-                RaisePropertyChanged("PupilID")
-                ' PupilID_Visible depends on whether PupilID is Nothing, so it is refreshed
-                ' with the value, along with the lookup selection bound to it.
-                RaisePropertyChanged("PupilID_Visible")
-                RaisePropertyChanged("PupilID_PupilIDLK")
-            End If
-            Me.ItemModel.MarkAsModified()
-
-            'If a child view model propagates the Modified state to the parent collection
-            If (Me.Attached) Then Me.ParentCollection.Modified = True
-
-            Me.Modified = True
-            Me.PropertyModified(Of Guid?)("PupilID", oldValue, True)
-
-        End Set
-    End Property
-
-    Public Overrides ReadOnly Property PupilID_Label As String
-        Get
-            Dim UserCodeLabel As String = ""
-            If UserGetLabelDsc("PupilID", UserCodeLabel) = False Then UserCodeLabel = XperiosLanguage.GetLanguageString("PupilID", "Pupil ID")
-            Return UserCodeLabel
-        End Get
-    End Property
 
     Public Overrides Property PupilID_IsChecked As Boolean
         Get
@@ -402,52 +313,8 @@ Partial Public Class AuditionApplicantViewModel
         End Get
     End Property
 
-    Public Overrides ReadOnly Property PupilID_ToolTip As String
-        Get
-            Dim UserTooltip As String = MyBase.UserDefinedToolTip("PupilID")
-            If UserTooltip = "" Then UserTooltip = ""
-            Return UserTooltip
-        End Get
-    End Property
 
-    Public Overrides Property Reason As String
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return "(Reason Value)"
-            ElseIf Me.ItemModel IsNot Nothing Then
-                Return Me.ItemModel.Reason
-            ElseIf Me.LKAuditionApplicantViewModel IsNot Nothing Then
-                Return Me.LKAuditionApplicantViewModel.GetValue(Of String)("Reason")
-            End If
-            Return Nothing
-        End Get
-        Set(value As String)
-            If value Is Nothing OrElse Me.ItemModel Is Nothing Then Return
-            Dim changed As Boolean
-            Dim oldValue As String = Me.ItemModel.Reason
-            changed = Me.ChangePropertyValue(Of String)(Me.ItemModel.Reason, value, "Reason")
 
-            If (changed) Then
-                RaisePropertyChanged("Reason")
-            End If
-            Me.ItemModel.MarkAsModified()
-
-            'If a child view model propagates the Modified state to the parent collection
-            If (Me.Attached) Then Me.ParentCollection.Modified = True
-
-            Me.Modified = True
-            Me.PropertyModified(Of String)("Reason", oldValue, True)
-
-        End Set
-    End Property
-
-    Public Overrides ReadOnly Property Reason_Label As String
-        Get
-            Dim UserCodeLabel As String = ""
-            If UserGetLabelDsc("Reason", UserCodeLabel) = False Then UserCodeLabel = XperiosLanguage.GetLanguageString("Reason", "Reason")
-            Return UserCodeLabel
-        End Get
-    End Property
 
     Public Overrides ReadOnly Property Reason_Visible As Boolean
         Get
@@ -469,57 +336,8 @@ Partial Public Class AuditionApplicantViewModel
         End Get
     End Property
 
-    Public Overrides ReadOnly Property Reason_ToolTip As String
-        Get
-            Dim UserTooltip As String = MyBase.UserDefinedToolTip("Reason")
-            If UserTooltip = "" Then UserTooltip = ""
-            Return UserTooltip
-        End Get
-    End Property
 
-    Public Overrides Property Remission As Guid?
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            ElseIf Me.ItemModel IsNot Nothing Then
-                If Me.ItemModel.Remission Is Nothing Then Return Nothing
-                Return Me.ItemModel.Remission
-            ElseIf Me.LKAuditionApplicantViewModel IsNot Nothing Then
-                Return Me.LKAuditionApplicantViewModel.GetValue(Of Guid?)("Remission")
-            End If
-            Return Nothing
-        End Get
-        Set(value As Guid?)
-            If Me.ItemModel Is Nothing Then Return
-            Dim changed As Boolean
-            Dim oldValue As Guid? = Me.ItemModel.Remission
-            changed = Me.ChangePropertyValue(Of Guid?)(Me.ItemModel.Remission, value, "Remission")
 
-            If (changed) Then
-                RaisePropertyChanged("Remission")
-                ' Remission_Visible depends on whether Remission is Nothing, so it is
-                ' refreshed with the value, along with the lookup selection bound to it.
-                RaisePropertyChanged("Remission_Visible")
-                RaisePropertyChanged("Remission_RemissionLK")
-            End If
-            Me.ItemModel.MarkAsModified()
-
-            'If a child view model propagates the Modified state to the parent collection
-            If (Me.Attached) Then Me.ParentCollection.Modified = True
-
-            Me.Modified = True
-            Me.PropertyModified(Of Guid?)("Remission", oldValue, True)
-
-        End Set
-    End Property
-
-    Public Overrides ReadOnly Property Remission_Label As String
-        Get
-            Dim UserCodeLabel As String = ""
-            If UserGetLabelDsc("Remission", UserCodeLabel) = False Then UserCodeLabel = XperiosLanguage.GetLanguageString("Remission", "Remission")
-            Return UserCodeLabel
-        End Get
-    End Property
 
     Public Overrides Property Remission_IsChecked As Boolean
         Get
@@ -575,13 +393,6 @@ Partial Public Class AuditionApplicantViewModel
         End Get
     End Property
 
-    Public Overrides ReadOnly Property Remission_ToolTip As String
-        Get
-            Dim UserTooltip As String = MyBase.UserDefinedToolTip("Remission")
-            If UserTooltip = "" Then UserTooltip = ""
-            Return UserTooltip
-        End Get
-    End Property
 
     'UserCode: RemissionAmt
     Public ReadOnly Property RemissionAmt_Formatted As String
@@ -593,45 +404,7 @@ Partial Public Class AuditionApplicantViewModel
             Return UserFormattedValue
         End Get
     End Property
-    Public Overrides Property RemissionAmt As Decimal
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return 1D
-            ElseIf Me.ItemModel IsNot Nothing Then
-                Return Me.ItemModel.RemissionAmt
-            ElseIf Me.LKAuditionApplicantViewModel IsNot Nothing Then
-                Return Me.LKAuditionApplicantViewModel.GetValue(Of Decimal)("RemissionAmt")
-            End If
-            Return Nothing
-        End Get
-        Set(value As Decimal)
-            If Me.ItemModel Is Nothing Then Return
-            Dim changed As Boolean
-            Dim oldValue As Decimal = Me.ItemModel.RemissionAmt
-            changed = Me.ChangePropertyValue(Of Decimal)(Me.ItemModel.RemissionAmt, value, "RemissionAmt")
 
-            If (changed) Then
-                RaisePropertyChanged("RemissionAmt")
-                RaisePropertyChanged("RemissionAmt_Formatted")
-            End If
-            Me.ItemModel.MarkAsModified()
-
-            'If a child view model propagates the Modified state to the parent collection
-            If (Me.Attached) Then Me.ParentCollection.Modified = True
-
-            Me.Modified = True
-            Me.PropertyModified(Of Decimal)("RemissionAmt", oldValue, True)
-
-        End Set
-    End Property
-
-    Public Overrides ReadOnly Property RemissionAmt_Label As String
-        Get
-            Dim UserCodeLabel As String = ""
-            If UserGetLabelDsc("RemissionAmt", UserCodeLabel) = False Then UserCodeLabel = XperiosLanguage.GetLanguageString("RemissionAmt", "Remission Amt")
-            Return UserCodeLabel
-        End Get
-    End Property
 
     Public Overrides ReadOnly Property RemissionAmt_Visible As Boolean
         Get
@@ -655,13 +428,6 @@ Partial Public Class AuditionApplicantViewModel
         End Get
     End Property
 
-    Public Overrides ReadOnly Property RemissionAmt_ToolTip As String
-        Get
-            Dim UserTooltip As String = MyBase.UserDefinedToolTip("RemissionAmt")
-            If UserTooltip = "" Then UserTooltip = ""
-            Return UserTooltip
-        End Get
-    End Property
 
     'UserCode: SiblingDiscount
     Public ReadOnly Property SiblingDiscount_Formatted As String
@@ -672,37 +438,6 @@ Partial Public Class AuditionApplicantViewModel
             If UserGetFormattedValue("SiblingDiscount", UserFormattedValue) = False Then UserFormattedValue = String.Format("{0:c}", SiblingDiscount)
             Return UserFormattedValue
         End Get
-    End Property
-    Public Overrides Property SiblingDiscount As Decimal
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return 1D
-            ElseIf Me.ItemModel IsNot Nothing Then
-                Return Me.ItemModel.SiblingDiscount
-            ElseIf Me.LKAuditionApplicantViewModel IsNot Nothing Then
-                Return Me.LKAuditionApplicantViewModel.GetValue(Of Decimal)("SiblingDiscount")
-            End If
-            Return Nothing
-        End Get
-        Set(value As Decimal)
-            If Me.ItemModel Is Nothing Then Return
-            Dim changed As Boolean
-            Dim oldValue As Decimal = Me.ItemModel.SiblingDiscount
-            changed = Me.ChangePropertyValue(Of Decimal)(Me.ItemModel.SiblingDiscount, value, "SiblingDiscount")
-
-            If (changed) Then
-                RaisePropertyChanged("SiblingDiscount")
-                RaisePropertyChanged("SiblingDiscount_Formatted")
-            End If
-            Me.ItemModel.MarkAsModified()
-
-            'If a child view model propagates the Modified state to the parent collection
-            If (Me.Attached) Then Me.ParentCollection.Modified = True
-
-            Me.Modified = True
-            Me.PropertyModified(Of Decimal)("SiblingDiscount", oldValue, True)
-
-        End Set
     End Property
 
 #End Region

@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public Class AuditionApplicantViewModel
-    Inherits PupilActivityViewModel
 
     ''' <summary>
     ''' Visibility rule used by every *_Visible property in this class: a user-code setting of Hide

@@ -3,7 +3,6 @@ Imports System.Threading
 
 
 Partial Public Class AuditionApplicantViewModel
-    Inherits PupilActivityViewModel
 
     <VSEditor("tblDebtor", "DebtAllowanceDate")>
     Public ReadOnly Property Debtor_DebtAllowanceDate As Date?

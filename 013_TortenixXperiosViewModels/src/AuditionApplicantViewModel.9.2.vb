@@ -2,32 +2,9 @@ Imports Tortenix.Core
 Imports Tortenix.Core.ViewModels
 
 Partial Public Class AuditionApplicantViewModel
-    Inherits PupilActivityViewModel
 
 #Region "Properties"
 
-    Public ReadOnly Property AuditionTimeSlot_Duration_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("AuditionTimeSlot_Duration")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Automatic
-                    If ViewMode = TortenixCoreEnums.ViewModeEnum.ReadOnly Then
-                        If AuditionTimeSlot_Duration = 0 Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
 
     '-----------------------------------------------
@@ -165,60 +142,8 @@ Partial Public Class AuditionApplicantViewModel
         End Get
     End Property
 
-    <VSEditor("tblBursary", "BursaryDsc", MaxLength:=50)>
-    Public ReadOnly Property Bursary1_BursaryDsc As String
-        Get
-            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
-                Return "(BursaryDsc Value)"
-            Else
-                If Bursary1_BursaryLK Is Nothing Then
-                    Return Nothing
-                Else
-                    Return Bursary1_BursaryLK.BursaryDsc
-                End If
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property Bursary1_BursaryDsc_Label As String
-        Get
-            Dim result As String = ""
-            ' A label from UserGetLabelDsc takes priority. Otherwise the language string for key
-            ' "BursaryDsc" is used, with "Bursary" as its default text.
-            If UserGetLabelDsc("Bursary1_BursaryDsc", result) = False Then
-                result = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("BursaryDsc", "Bursary")
-            End If
-            Return result
-        End Get
-    End Property
 
-    Public ReadOnly Property Bursary1_BursaryDsc_Visible As Boolean
-        Get
-            ' Hidden and Visible from UserCodeCheckVisibility win outright. Automatic always shows
-            ' the field outside read-only mode, and in read-only mode only when it holds a value.
-            ' Any other result hides it.
-            Select Case UserCodeCheckVisibility("Bursary1_BursaryDsc")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Automatic
-                    If ViewMode = TortenixCoreEnums.ViewModeEnum.ReadOnly Then
-                        ' In VB a Nothing string compares equal to "", so a missing bursary hides
-                        ' the description just as an empty one does.
-                        If Bursary1_BursaryDsc = "" Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
     <VSEditor("tblBursary", "Archive")>
     Public ReadOnly Property Bursary1_Archive As Boolean
@@ -237,40 +162,7 @@ Partial Public Class AuditionApplicantViewModel
         End Get
     End Property
 
-    Public ReadOnly Property Bursary1_Archive_Label As String
-        Get
-            Dim result As String = ""
-            ' The label key is "Archive", with "Archive" as the default text when no user label
-            ' exists.
-            If UserGetLabelDsc("Bursary1_Archive", result) = False Then
-                result = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("Archive", "Archive")
-            End If
-            Return result
-        End Get
-    End Property
 
-    Public ReadOnly Property Bursary1_Archive_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Bursary1_Archive")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Automatic
-                    If ViewMode = TortenixCoreEnums.ViewModeEnum.ReadOnly Then
-                        If Nullable.Equals(Bursary1_Archive, Nothing) Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
 
     '-----------------------------------------------
@@ -393,55 +285,8 @@ Partial Public Class AuditionApplicantViewModel
         End Get
     End Property
 
-    <VSEditor("tblBursary", "BursaryDsc", MaxLength:=50)>
-    Public ReadOnly Property Bursary2_BursaryDsc As String
-        Get
-            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
-                Return "(BursaryDsc Value)"
-            Else
-                If Bursary2_BursaryLK Is Nothing Then
-                    Return Nothing
-                Else
-                    Return Bursary2_BursaryLK.BursaryDsc
-                End If
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property Bursary2_BursaryDsc_Label As String
-        Get
-            Dim result As String = ""
-            If UserGetLabelDsc("Bursary2_BursaryDsc", result) = False Then
-                result = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("BursaryDsc", "Bursary")
-            End If
-            Return result
-        End Get
-    End Property
 
-    Public ReadOnly Property Bursary2_BursaryDsc_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Bursary2_BursaryDsc")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Automatic
-                    If ViewMode = TortenixCoreEnums.ViewModeEnum.ReadOnly Then
-                        ' A Nothing description equals "" in VB, so an unresolved second bursary
-                        ' is hidden in read-only mode.
-                        If Bursary2_BursaryDsc = "" Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
     <VSEditor("tblBursary", "Archive")>
     Public ReadOnly Property Bursary2_Archive As Boolean
@@ -460,38 +305,7 @@ Partial Public Class AuditionApplicantViewModel
         End Get
     End Property
 
-    Public ReadOnly Property Bursary2_Archive_Label As String
-        Get
-            Dim result As String = ""
-            If UserGetLabelDsc("Bursary2_Archive", result) = False Then
-                result = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("Archive", "Archive")
-            End If
-            Return result
-        End Get
-    End Property
 
-    Public ReadOnly Property Bursary2_Archive_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Bursary2_Archive")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Automatic
-                    If ViewMode = TortenixCoreEnums.ViewModeEnum.ReadOnly Then
-                        If Nullable.Equals(Bursary2_Archive, Nothing) Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
 #End Region '"Properties"
 
@@ -499,14 +313,6 @@ Partial Public Class AuditionApplicantViewModel
 
 #Region "Contact Lookup"
 
-    ''' <summary>
-    ''' Awaitable form of the booker contact load. Await it before reading Booker_ContactLK when the
-    ''' loaded entry is needed, because the property getter only starts loads and does not wait for
-    ''' them.
-    ''' </summary>
-    Public Async Function EnsureBooker_ContactLKLoadedAsync() As Task
-        Await Tortenix.Core.ViewModels.VMBase.EnsureLookupLoadedAsync(m_Booker_ContactLK, Booker_ContactLK)
-    End Function
 
     'Contact lookup
     Public Property Booker_ContactLK As LKContactViewModel
@@ -574,378 +380,28 @@ Partial Public Class AuditionApplicantViewModel
         End Get
     End Property
 
-    <VSEditor("tblContact", "ContactName", MaxLength:=100)>
-    Public ReadOnly Property Booker_ContactName As String
-        Get
-            If Bootstrapper.IsDesignMode = True Then
-                Return "(ContactName Value)"
-            Else
-                If Booker_ContactLK Is Nothing Then
-                    Return Nothing
-                Else
-                    Return Booker_ContactLK.ContactName
-                End If
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property Booker_ContactName_Label As String
-        Get
-            Dim result As String = ""
-            ' A user label wins. Otherwise the language key "ContactName" is used, with "Contact
-            ' Name" as its default text.
-            If UserGetLabelDsc("Booker_ContactName", result) = False Then
-                result = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ContactName", "Contact Name")
-            End If
-            Return result
-        End Get
-    End Property
 
-    Public ReadOnly Property Booker_ContactName_Visible As Boolean
-        Get
-            ' Automatic hides the field only in read-only mode, and only when the contact name is
-            ' empty or Nothing. Any unexpected visibility result hides it.
-            Select Case UserCodeCheckVisibility("Booker_ContactName")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Automatic
-                    If ViewMode = TortenixCoreEnums.ViewModeEnum.ReadOnly Then
-                        ' A Nothing name equals "" in VB, so a contact not yet loaded is hidden in
-                        ' read-only mode.
-                        If Booker_ContactName = "" Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
-    <VSEditor("tblContact", "Individual")>
-    Public ReadOnly Property Booker_Individual As Boolean
-        Get
-            If Bootstrapper.IsDesignMode = True Then
-                Return Nothing
-            Else
-                If Booker_ContactLK Is Nothing Then
-                    ' Boolean result: Nothing becomes False, so having no contact reads the same
-                    ' as a contact that is not an individual.
-                    Return Nothing
-                Else
-                    Return Booker_ContactLK.Individual
-                End If
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property Booker_Individual_Label As String
-        Get
-            Dim result As String = ""
-            If UserGetLabelDsc("Booker_Individual", result) = False Then
-                result = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("Individual", "Individual")
-            End If
-            Return result
-        End Get
-    End Property
 
-    Public ReadOnly Property Booker_Individual_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Booker_Individual")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Automatic
-                    If ViewMode = TortenixCoreEnums.ViewModeEnum.ReadOnly Then
-                        If Nullable.Equals(Booker_Individual, Nothing) Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
-    <VSEditor("tblContact", "Title", MaxLength:=10)>
-    Public ReadOnly Property Booker_Title As String
-        Get
-            If Bootstrapper.IsDesignMode = True Then
-                Return "(Title Value)"
-            Else
-                If Booker_ContactLK Is Nothing Then
-                    ' With no contact loaded this returns Nothing, which the read-only visibility
-                    ' rule treats as empty.
-                    Return Nothing
-                Else
-                    Return Booker_ContactLK.Title
-                End If
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property Booker_Title_Label As String
-        Get
-            Dim result As String = ""
-            If UserGetLabelDsc("Booker_Title", result) = False Then
-                result = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("Title", "Title")
-            End If
-            Return result
-        End Get
-    End Property
 
-    Public ReadOnly Property Booker_Title_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Booker_Title")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Automatic
-                    If ViewMode = TortenixCoreEnums.ViewModeEnum.ReadOnly Then
-                        ' A Nothing or empty title hides the field only in read-only mode. Edit
-                        ' modes always show it.
-                        If Booker_Title = "" Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
-    <VSEditor("tblContact", "FirstName", MaxLength:=30)>
-    Public ReadOnly Property Booker_FirstName As String
-        Get
-            If Bootstrapper.IsDesignMode = True Then
-                Return "(FirstName Value)"
-            Else
-                If Booker_ContactLK Is Nothing Then
-                    Return Nothing
-                Else
-                    Return Booker_ContactLK.FirstName
-                End If
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property Booker_FirstName_Label As String
-        Get
-            Dim result As String = ""
-            If UserGetLabelDsc("Booker_FirstName", result) = False Then
-                result = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("FirstName", "First Name")
-            End If
-            Return result
-        End Get
-    End Property
 
-    Public ReadOnly Property Booker_FirstName_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Booker_FirstName")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Automatic
-                    If ViewMode = TortenixCoreEnums.ViewModeEnum.ReadOnly Then
-                        If Booker_FirstName = "" Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
-    <VSEditor("tblContact", "MiddleName", MaxLength:=30)>
-    Public ReadOnly Property Booker_MiddleName As String
-        Get
-            If Bootstrapper.IsDesignMode = True Then
-                Return "(MiddleName Value)"
-            Else
-                If Booker_ContactLK Is Nothing Then
-                    Return Nothing
-                Else
-                    Return Booker_ContactLK.MiddleName
-                End If
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property Booker_MiddleName_Label As String
-        Get
-            Dim result As String = ""
-            If UserGetLabelDsc("Booker_MiddleName", result) = False Then
-                result = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("MiddleName", "Middle Name")
-            End If
-            Return result
-        End Get
-    End Property
 
-    Public ReadOnly Property Booker_MiddleName_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Booker_MiddleName")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Automatic
-                    If ViewMode = TortenixCoreEnums.ViewModeEnum.ReadOnly Then
-                        If Booker_MiddleName = "" Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
-    <VSEditor("tblContact", "LastName", MaxLength:=30)>
-    Public ReadOnly Property Booker_LastName As String
-        Get
-            If Bootstrapper.IsDesignMode = True Then
-                Return "(LastName Value)"
-            Else
-                If Booker_ContactLK Is Nothing Then
-                    Return Nothing
-                Else
-                    Return Booker_ContactLK.LastName
-                End If
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property Booker_LastName_Label As String
-        Get
-            Dim result As String = ""
-            If UserGetLabelDsc("Booker_LastName", result) = False Then
-                result = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("LastName", "Last Name")
-            End If
-            Return result
-        End Get
-    End Property
 
-    Public ReadOnly Property Booker_LastName_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Booker_LastName")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Automatic
-                    If ViewMode = TortenixCoreEnums.ViewModeEnum.ReadOnly Then
-                        If Booker_LastName = "" Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
-    <VSEditor("tblContact", "KnownAs", MaxLength:=100)>
-    Public ReadOnly Property Booker_KnownAs As String
-        Get
-            If Bootstrapper.IsDesignMode = True Then
-                Return "(KnownAs Value)"
-            Else
-                If Booker_ContactLK Is Nothing Then
-                    Return Nothing
-                Else
-                    Return Booker_ContactLK.KnownAs
-                End If
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property Booker_KnownAs_Label As String
-        Get
-            Dim result As String = ""
-            If UserGetLabelDsc("Booker_KnownAs", result) = False Then
-                result = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("KnownAs", "Known As")
-            End If
-            Return result
-        End Get
-    End Property
 
-    Public ReadOnly Property Booker_KnownAs_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Booker_KnownAs")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Automatic
-                    If ViewMode = TortenixCoreEnums.ViewModeEnum.ReadOnly Then
-                        If Booker_KnownAs = "" Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
-    <VSEditor("tblContact", "Email", MaxLength:=100)>
-    Public ReadOnly Property Booker_Email As String
-        Get
-            If Bootstrapper.IsDesignMode = True Then
-                Return "(Email Value)"
-            Else
-                If Booker_ContactLK Is Nothing Then
-                    Return Nothing
-                Else
-                    Return Booker_ContactLK.Email
-                End If
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property Booker_Email_Label As String
-        Get
-            Dim result As String = ""
-            If UserGetLabelDsc("Booker_Email", result) = False Then
-                result = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("Email", "Email")
-            End If
-            Return result
-        End Get
-    End Property
 
 #End Region '"Contact Lookup"
 

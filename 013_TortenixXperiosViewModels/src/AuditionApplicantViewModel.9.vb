@@ -8,9 +8,8 @@ Imports Tortenix.Xperios.Client
 ''' projections of the debtor contact and of the linked discount code, each with a _Label, a
 ''' _Visible and sometimes a _Formatted companion. It also loads the invoice lookup on demand.
 ''' </summary>
-Public Class AuditionApplicantViewModel
+Public Partial Class AuditionApplicantViewModel
 
-    Inherits PupilActivityViewModel
 
 
 #Region "PROPERTIES"

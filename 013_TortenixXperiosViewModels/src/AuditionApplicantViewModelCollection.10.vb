@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class AuditionApplicantViewModelCollection
-    Inherits XperiosViewModelCollectionBase(Of AuditionApplicantViewModel, AuditionApplicantModel)
 
 
 #Region " AuditionApplicant Helpers "

@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class AuditionApplicantViewModelCollection
-    Inherits CollectionViewModelWithLookupBase
 
     Public Async Function GetLookupListAsync(Optional Predicate As String = "", Optional ClearList As Boolean = True) As Task(Of ServerReplyContext)
         ' Clearing happens before the lookup, so if the lookup fails with ClearList True, the

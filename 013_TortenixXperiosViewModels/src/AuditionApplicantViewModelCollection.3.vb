@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Core
 
 Partial Public Class AuditionApplicantViewModelCollection
-    Inherits CollectionViewModelBase(Of AuditionApplicantViewModel, LKAuditionApplicantModel, LKAuditionApplicantViewModel)
 
 #Region "methods"
 

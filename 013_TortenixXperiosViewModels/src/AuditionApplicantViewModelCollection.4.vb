@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class AuditionApplicantViewModelCollection
-    Inherits ListItemBaseViewModelCollection(Of LKAuditionApplicantModel, LKAuditionApplicantViewModel, AuditionApplicantProxy, AuditionApplicantModel, AuditionApplicantViewModel)
 #Region "Lookup"
 
     Public Async Function GetLookupByInterestSourceAsync(ByVal InterestSource As System.Guid, Optional ByVal ClearList As Boolean = True) As Task(Of ServerReplyContext)

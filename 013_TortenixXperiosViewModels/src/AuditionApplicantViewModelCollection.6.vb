@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class AuditionApplicantViewModelCollection
-    Inherits XperiosViewModelCollection(Of AuditionApplicantViewModel, AuditionApplicantModel)
 
 
     ''' <summary>

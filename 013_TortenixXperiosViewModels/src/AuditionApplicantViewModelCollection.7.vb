@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class AuditionApplicantViewModelCollection
-    Inherits ViewModelCollection(Of AuditionApplicantModel, AuditionApplicantViewModel)
 
 
     ''' <summary>

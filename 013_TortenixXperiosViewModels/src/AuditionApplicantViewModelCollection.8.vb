@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.Core.Request
 
 
 Partial Public Class AuditionApplicantViewModelCollection
-	Inherits ViewModelCollection(Of AuditionApplicantViewModel, AuditionApplicantModel, Guid)
 
 #Region "Query Results"
 

@@ -7,7 +7,6 @@ Imports SkiaSharp
 Imports Tortenix.Xperios.Core
 
 Partial Public Class AuditionViewModel
-    Inherits RecordCardBaseViewModel(Of AuditionModel)
     Implements IPupilActivityParentViewModel
     Implements IActivityServiceViewModel
 

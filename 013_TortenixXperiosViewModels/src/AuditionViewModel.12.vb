@@ -10,7 +10,6 @@ Imports Tortenix.Xperios.Core.DataEnums
 #End Region
 
 Partial Public Class AuditionViewModel
-	Inherits RecordCardBaseViewModel(Of AuditionModel)
 
 #Region " Methods "
 

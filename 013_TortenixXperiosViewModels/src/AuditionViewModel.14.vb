@@ -10,7 +10,6 @@ Imports Tortenix.Xperios.Client
 
 Partial Public Class AuditionViewModel
 
-    Inherits RecordCardBaseViewModel(Of AuditionModel)
     Implements IPupilActivityParentViewModel
     Implements IActivityServiceViewModel
 

@@ -7,7 +7,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.ViewModels.RecordCard
 
 Partial Public Class AuditionViewModel
-    Inherits Tortenix.Xperios.ViewModels.RecordCard.RecordCardBaseViewModel(Of Tortenix.Xperios.Models.AuditionModel)
     Implements Tortenix.Xperios.ViewModels.IPupilActivityParentViewModel, Tortenix.Xperios.ViewModels.IActivityServiceViewModel
 
     #Region " Lookups "

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Models
 
 
 Partial Public Class AuditionViewModel
-    Inherits RecordCardBaseViewModel(Of AuditionModel)
     Implements IPupilActivityParentViewModel, IActivityServiceViewModel
 
 

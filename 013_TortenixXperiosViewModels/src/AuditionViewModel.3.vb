@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Core
 Imports System.Collections.Generic
 
 Partial Public Class AuditionViewModel
-    Inherits RecordCardBaseViewModel(Of AuditionModel)
     Implements IPupilActivityParentViewModel, IActivityServiceViewModel
 
 #Region "Defaults Settings"

@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Core
 
 Partial Public Class AuditionViewModel
-    Inherits RecordCardBaseViewModel(Of AuditionModel)
     Implements IPupilActivityParentViewModel
     Implements IActivityServiceViewModel
 

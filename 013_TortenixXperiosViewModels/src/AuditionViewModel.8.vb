@@ -8,7 +8,6 @@ Imports Tortenix.Xperios.Models
 #End Region 'Imports
 
 Partial Public Class AuditionViewModel
-    Inherits RecordCardBaseViewModel(Of AuditionModel)
     Implements IPupilActivityParentViewModel, IActivityServiceViewModel
 
 #Region "LK ServiceType"

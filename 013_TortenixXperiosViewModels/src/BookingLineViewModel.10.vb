@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public Class BookingLineViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "Properties"
 

@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class BookingLineViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "Constructor"
     Public Sub New(ByVal ParentCollection As BookingLineViewModelCollection, ByVal Attach As Boolean, ByVal ItemModel As IBaseModel, Optional LKViewModel As ILKBaseViewModel = Nothing, Optional ComplexViewModel As Boolean = False)

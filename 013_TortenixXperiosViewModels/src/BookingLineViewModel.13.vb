@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class BookingLineViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' Lookup lists are shared through ParentCollection when the line belongs to one, and the local

@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.Models
 Imports SkiaSharp
 
 Partial Public Class BookingLineViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' Flags for individual code values ignore the current rate and answer only from the user

@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Render = Tortenix.Xperios.Client
 
 Partial Public Class BookingLineViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' Every _Visible property here follows one rule. A user Hide or Show setting wins.

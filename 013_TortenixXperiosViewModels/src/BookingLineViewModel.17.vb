@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.Client
 Imports Tortenix.Xperios.Core
 
 Partial Public Class BookingLineViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' Visibility of the terms-and-conditions detail. A user-code rule of Hide or Show always

@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Language
 Imports Tortenix.Xperios.Models
 Partial Public Class BookingLineViewModel
-    Inherits ListModifyItemBaseViewModel
 
 
 #Region "LK_ServiceType"

@@ -6,7 +6,6 @@ Imports PX.DTO
 Imports PX.Enums
 
 Partial Public Class BookingLineViewModel
-       Inherits ListModifyItemBaseViewModel
 
 #Region "Properties"
 

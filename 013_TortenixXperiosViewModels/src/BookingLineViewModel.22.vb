@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public Class BookingLineViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' Each field below has a value read through TransferedFrom_TuitionApplicantLK, a _Label and a

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Core
 Imports VelneNor.SDK
 
 Partial Public Class BookingLineViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "TransferedFrom/Tuition Applicant"
 

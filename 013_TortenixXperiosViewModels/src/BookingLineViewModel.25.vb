@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Core.TortenixCoreEnums
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class BookingLineViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' (LookUp-Only) TuitionApplicant

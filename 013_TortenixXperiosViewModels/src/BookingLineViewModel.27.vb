@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class BookingLineViewModel
-    Inherits ListModifyItemBaseViewModel
 
 
     Protected Overrides Async Function LoadLinkedTablesAsync() As Task(Of ServerReplyContext)

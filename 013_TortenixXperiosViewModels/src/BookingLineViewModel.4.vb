@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class BookingLineViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "DelegateType4Qty"
     Public ReadOnly Property DelegateType4Qty_Label As String

@@ -1,5 +1,4 @@
 Partial Public Class BookingLineViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "tblBookingLine - Partial, completed manually - Source: bookingLine.vb"
 

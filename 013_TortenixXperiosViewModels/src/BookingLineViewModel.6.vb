@@ -3,7 +3,7 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Core.TortenixCoreEnums
 
-Partial Public Class BookingLineViewModel : Inherits ListModifyItemBaseViewModel
+Partial Public Class BookingLineViewModel
 
 #Region "Properties"
 

@@ -10,7 +10,6 @@ Imports System.Threading
 
 
 Partial Public Class BookingLineViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' The editor attribute ties this property to column PartLevel of tblBookingLine, with

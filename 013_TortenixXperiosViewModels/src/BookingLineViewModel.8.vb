@@ -7,7 +7,6 @@ Imports Tortenix.Xperios.Models
 Imports SkiaSharp
 
 Partial Public Class BookingLineViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' Each payment date follows one pattern: the value property, plus _Formatted, _Label,

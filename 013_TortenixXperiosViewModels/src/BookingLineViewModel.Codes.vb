@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class BookingLineViewModel
-	Inherits ListModifyItemBaseViewModel
 
 	''' <summary>
 	''' Loads the linked audition time slot from the server unless the one already held matches

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Core
 
 Partial Public Class CentreViewModel
-    Inherits RecordCardBaseViewModel(Of Models.CentreModel)
     Implements IContactTypeViewModel, IActivityClientViewModel
 
     ''' <summary>

@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Client
 
 Partial Public Class CentreViewModel
-    Inherits RecordCardBaseViewModel(Of CentreModel)
     Implements IContactTypeViewModel
     Implements IActivityClientViewModel
 

@@ -12,7 +12,6 @@ Imports Tortenix.Xperios.DataProxy.DataMethodArgs
 Imports Tortenix.Xperios.Client
 
 Partial Public Class CentreViewModel
-    Inherits RecordCardBaseViewModel(Of CentreModel)
     Implements IContactTypeViewModel, IActivityClientViewModel
 
     ''' <summary>

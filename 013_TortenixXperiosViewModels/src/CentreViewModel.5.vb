@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class CentreViewModel
-    Inherits RecordCardBaseViewModel(Of Global.Tortenix.Xperios.Models.CentreModel)
     Implements IContactTypeViewModel
     Implements IActivityClientViewModel
 

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class CentreViewModel
-    Inherits RecordCardBaseViewModel(Of CentreModel)
     Implements IContactTypeViewModel, IActivityClientViewModel
 
     ''' <summary>

@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Models
 Imports VelneNor
 
 Partial Public Class CentreViewModel
-    Inherits RecordCardBaseViewModel(Of CentreModel)
     Implements IContactTypeViewModel
     Implements IActivityClientViewModel
 

@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Models.XperiosEnums
 Imports VelneNor.Core
 
 Partial Public Class CentreViewModel
-    Inherits RecordCardBaseViewModel(Of CentreModel)
     Implements IContactTypeViewModel
     Implements IActivityClientViewModel
 

@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.Models
 #End Region
 
 Partial Public Class CentreViewModel
-    Inherits RecordCardBaseViewModel(Of CentreModel)
     Implements IContactTypeViewModel
     Implements IActivityClientViewModel
 

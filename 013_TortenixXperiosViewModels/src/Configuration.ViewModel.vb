@@ -9,7 +9,6 @@ Imports Tortenix.Xperios.Core.CoreFunctions
 
 
 Partial Public Class ConfigurationViewModel
-    Inherits Tortenix.Xperios.ViewModels.RecordCardBaseViewModel(Of ConfigurationModel)
 
 #Region " ':Parent Properties"
 #End Region

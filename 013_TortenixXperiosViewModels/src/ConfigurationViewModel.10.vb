@@ -14,7 +14,6 @@ Imports Xperios.ClientCore.ModelEvents
 Imports Xperios.ClientCore.ModelParams
 
 Partial Public Class ConfigurationViewModel
-    Inherits RecordCardBaseViewModel(Of ConfigurationModel)
 
     ''' <summary>
     ''' Each configuration option follows the same pattern. A bound value property is tagged

@@ -2,7 +2,6 @@ Imports System.ComponentModel
 Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 Partial Public Class ConfigurationViewModel
-    Inherits RecordCardBaseViewModel(Of ConfigurationModel)
 
     ''' <summary>
     ''' This partial class exposes each tblConfiguration column as a group of bindable members: the

@@ -5,7 +5,6 @@ Imports System.Linq
 Imports System.ComponentModel
 
 Partial Public Class ConfigurationViewModel
-    Inherits RecordCardBaseViewModel(Of ConfigurationModel)
 
     ''' <summary>
     ''' Record-card view model for the configuration record. Each field follows one pattern: a value

@@ -5,7 +5,6 @@ Imports VelneNor.SDKCore
 
 
 Partial Public Class ConfigurationViewModel
-    Inherits RecordCardBaseViewModel(Of ConfigurationModel)
 
 #Region "Service_Parameters Property"
 

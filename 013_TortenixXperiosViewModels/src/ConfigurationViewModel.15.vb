@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Models
 Imports Azure.Core
 
 Partial Public Class ConfigurationViewModel
-    Inherits RecordCardBaseViewModel(Of ConfigurationModel)
 
     Public ReadOnly Property PupilConsent2ServiceTypeCategoryGroup_SchoolTuition_Visible As Boolean
         Get

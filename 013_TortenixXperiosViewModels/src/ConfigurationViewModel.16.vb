@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ConfigurationViewModel
-  Inherits RecordCardBaseViewModel(Of ConfigurationModel)
 
 
   <VSEditor("tblConfiguration", "PupilConsent4IncludeAdult")>

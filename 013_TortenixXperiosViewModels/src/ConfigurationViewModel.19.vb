@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Models
 
 Partial Public Class ConfigurationViewModel
 
-    Inherits RecordCardBaseViewModel(Of ConfigurationModel)
 
 
 #Region "Properties"

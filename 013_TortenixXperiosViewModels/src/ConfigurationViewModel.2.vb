@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public Class ConfigurationViewModel
-    Inherits RecordCardBaseViewModel(Of Models.ConfigurationModel)
 
     ''' <summary>
     ''' Choices for the consent 2 grouping, used as the items of a selector. The Selected

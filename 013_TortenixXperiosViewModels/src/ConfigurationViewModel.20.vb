@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Models
 Imports VelneNor.SDKCore.Models
 
 Partial Public Class ConfigurationViewModel
-    Inherits RecordCardBaseViewModel(Of ConfigurationModel)
 #Region "Parent View Models"
 
 #End Region

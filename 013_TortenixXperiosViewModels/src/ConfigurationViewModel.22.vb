@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.DataProxy
 
 
 Partial Public Class ConfigurationViewModel
-    Inherits RecordCardBaseViewModel(Of ConfigurationModel)
 
     ''' <summary>
     ''' The label, visibility and tooltip members share the key "UseDepartment". Changing the

@@ -9,7 +9,6 @@ Imports Microsoft.CodeAnalysis
 Imports SkiaSharp
 
 Partial Public Class ConfigurationViewModel
-    Inherits RecordCardBaseViewModel(Of ConfigurationModel)
 
     ''' <summary>
     ''' View model for the configuration record. Each setting has a value property over ItemModel,

@@ -9,7 +9,6 @@ Imports System.ComponentModel
 Imports VelneNor.SDK
 
 Partial Public Class ConfigurationViewModel
-    Inherits RecordCardBaseViewModel(Of Global.Tortenix.Xperios.Models.ConfigurationModel)
 
 
     Public ReadOnly Property PupilConsent1ServiceType_InviteNotificationFrequency_Visible As Boolean

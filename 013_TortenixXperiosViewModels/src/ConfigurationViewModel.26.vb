@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Models
 
 
 Partial Public Class ConfigurationViewModel
-    Inherits RecordCardBaseViewModel(Of Tortenix.Xperios.Models.ConfigurationModel)
 
 #Region " [LK_ServiceType] Data Area "
 

@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public Class ConfigurationViewModel
-    Inherits RecordCardBaseViewModel(Of Models.ConfigurationModel)
 
 #Region " Properties "
 

@@ -8,7 +8,6 @@ Imports SQLite
 Imports System.ComponentModel
 
 Partial Public Class ConfigurationViewModel
-    Inherits RecordCardBaseViewModel(Of ConfigurationModel)
 
 #Region "tblServiceType FIELDS"
 

@@ -8,7 +8,6 @@ Imports System.Threading
 
 
 Partial Public Class ConfigurationViewModel
-    Inherits RecordCardBaseViewModel(Of ConfigurationModel)
 
     ''' <summary>
     ''' This field has visibility only in this class, with no value or caption property

@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Client
 Imports Tortenix.Xperios.Core.TortenixCoreEnums
 
 Partial Public Class ConfigurationViewModel
-    Inherits RecordCardBaseViewModel(Of ConfigurationModel)
 
 #Region "PUPIL CONSENT 3 - Service Type"
 

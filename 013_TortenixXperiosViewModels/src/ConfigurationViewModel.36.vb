@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class ConfigurationViewModel
-    Inherits Tortenix.Xperios.ViewModels.RecordCardBaseViewModel(Of ConfigurationModel)
 
     ''' <summary>
     ''' The attribute pairs this property with the DirectPurchase column of tblServiceType. The

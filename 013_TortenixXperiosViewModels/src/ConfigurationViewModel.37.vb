@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ConfigurationViewModel
-    Inherits RecordCardBaseViewModel(Of Models.ConfigurationModel)
 
     ''' <summary>
     ''' Each setting has up to three members: the value read from the linked service type, a label,

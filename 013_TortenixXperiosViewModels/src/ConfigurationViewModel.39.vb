@@ -5,7 +5,6 @@ Imports System.Net.Http
 Imports Tortenix.Xperios.ViewModels.TortenixCoreEnums
 
 Partial Public Class ConfigurationViewModel
-    Inherits RecordCardBaseViewModel(Of ConfigurationModel)
 
 
 #Region " PupilConsent4ServiceType (LK) "

@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Core.TortenixCoreEnums
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ConfigurationViewModel
-    Inherits RecordCardBaseViewModel(Of ConfigurationModel)
 
 #Region "Field_Properties_INotifyPropertyChanged"
 

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ConfigurationViewModel
-  Inherits RecordCardBaseViewModel(Of Tortenix.Xperios.Models.ConfigurationModel)
 
   ''' <summary>
   ''' All visibility properties in this file follow the same order. An explicit Hide or Show from

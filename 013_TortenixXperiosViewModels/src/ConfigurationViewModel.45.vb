@@ -3,7 +3,6 @@ Imports System.ComponentModel
 
 
 Partial Public Class ConfigurationViewModel
-    Inherits RecordCardBaseViewModel(Of Global.Tortenix.Xperios.Models.ConfigurationModel)
 
     ''' <summary>
     ''' Every option in this class follows one pattern: a value read from the selected service type,

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Models
 
 
 Partial Public Class ConfigurationViewModel
-    Inherits RecordCardBaseViewModel(Of ConfigurationModel)
 
     '-----------------------------------BEGIN DESIGNER LOCK - EDIT ONLY BETWEEN HERE - ADD CUSTOM CODE BELOW-----------------------------------
 #Region "Property (Tortenix - Do not edit)"

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Models
 Imports System.Runtime.InteropServices
 Imports System.Text.Json.Serialization
 Partial Public Class ConfigurationViewModel
-    Inherits RecordCardBaseViewModel(Of ConfigurationModel)
 
     ''' <summary>
     ''' Each setting follows one pattern: a read-only value taken from

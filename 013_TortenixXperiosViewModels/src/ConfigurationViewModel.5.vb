@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.Models
 #End Region
 
 Partial Public Class ConfigurationViewModel
-    Inherits RecordCardBaseViewModel(Of ConfigurationModel)
 #Region "Properties"
 
 

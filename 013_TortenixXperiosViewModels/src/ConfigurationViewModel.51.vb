@@ -7,7 +7,6 @@ Imports Tortenix.Xperios.DataProxy.Utils
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ConfigurationViewModel
-    Inherits RecordCardBaseViewModel(Of ConfigurationModel)
 
 #Region " Generated Lookup "
 #Region "ServiceType"

@@ -5,7 +5,6 @@ Imports SkiaSharp
 
 
 Partial Public Class ConfigurationViewModel
-    Inherits RecordCardBaseViewModel(Of ConfigurationModel)
 
 
     Public Overrides Sub InitialiseViewModel()

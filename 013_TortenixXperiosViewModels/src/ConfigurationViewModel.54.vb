@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Client.Services
 Imports Tortenix.Xperios.ViewModels.ConfigurationViewModel.FinancialStatementOption
 
 Partial Public Class ConfigurationViewModel
-    Inherits ViewModels.RecordCardBaseViewModel(Of Tortenix.Xperios.Models.ConfigurationModel)
 
     ''' <summary>
     ''' Maps a property name to a visibility. Each rule reads the current values only, so a rule

@@ -10,7 +10,6 @@ Imports VelneNor.SDK
 #End Region
 
 Partial Public Class ConfigurationViewModel
-	Inherits RecordCardBaseViewModel(Of ConfigurationModel)
 
 #Region "Lifecycle override methods"
 

@@ -14,7 +14,6 @@ Imports Tortenix.Xperios.Models
 Imports System.Runtime.CompilerServices
 
 Partial Public Class ConfigurationViewModel
-    Inherits RecordCardBaseViewModel(Of ConfigurationModel)
 
 #Region "Enums"
 

@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports System.Threading
 
 Partial Public Class ConfigurationViewModel
-    Inherits RecordCardBaseViewModel(Of ConfigurationModel)
 
     ''' <summary>
     ''' The class wraps a single ConfigurationModel held in ItemModel. Each setting follows the same

@@ -1,6 +1,5 @@
 Imports Tortenix.Xperios.Core
 Partial Public Class ConfigurationViewModel
-    Inherits RecordCardBaseViewModel(Of Models.ConfigurationModel)
 
     ''' <summary>
     ''' Tooltip lookup order: a user-defined tooltip wins, else the translated text under the

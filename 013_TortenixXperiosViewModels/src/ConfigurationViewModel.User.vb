@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Extensions
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ConfigurationViewModel
-    Inherits RecordCardBaseViewModel(Of ConfigurationModel)
 
     ''' <summary>
     ''' Visibility comes from the user's field settings. Both Show and Notspecified display the

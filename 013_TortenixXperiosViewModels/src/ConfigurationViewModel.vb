@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Core.Culture
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ConfigurationViewModel
-    Inherits Tortenix.Xperios.ViewModels.RecordCardBaseViewModel(Of ConfigurationModel)
 
 
 #Region " Lookup Models "

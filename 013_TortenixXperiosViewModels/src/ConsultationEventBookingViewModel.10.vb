@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class ConsultationEventBookingViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "Linked Table View Models"
 

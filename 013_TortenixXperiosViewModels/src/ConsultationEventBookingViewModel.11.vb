@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.Utility
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class ConsultationEventBookingViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "Methods"
 

@@ -8,7 +8,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ConsultationEventBookingViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' This part of the partial class exposes columns of the contact linked through

@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public Class ConsultationEventBookingViewModel
-Inherits ListModifyItemBaseViewModel
 
 #Region "<< TuitionApplicant_InterestSource >>"
 

@@ -5,7 +5,6 @@ Imports System.ComponentModel
 Imports System.Threading
 
 Partial Public Class ConsultationEventBookingViewModel
-    Inherits ListModifyItemBaseViewModel
 
 
 #Region " Fields "

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ConsultationEventBookingViewModel
-    Inherits TortenixModels.ListModifyItemBaseViewModel
 
 #Region "<ViewSource>    <PropertyGroup: TuitionApplicant>"
 

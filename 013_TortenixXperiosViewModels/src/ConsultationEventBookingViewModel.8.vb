@@ -1,7 +1,6 @@
 Imports Tortenix.XPerios.Core
 
 Partial Public Class ConsultationEventBookingViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' Read-only applicant fields on the booking view model. Each field has a value, a label and a

@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Models
 Imports VelneNor.SDKCore.OpenAPIs.Model
 
 Partial Public Class ConsultationEventBookingViewModel
-    Inherits ListModifyItemBaseViewModel
 
 <VSEditor("tblActivityRate", "ContactTimeBand1Pupils")>
 Public ReadOnly Property TuitionApplicant_ContactTimeBand1Pupils As Integer?

@@ -1,6 +1,5 @@
 Imports Tortenix.Xperios.Core
 Partial Public Class ConsultationEventBookingViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "LK Properties"
 

@@ -1,6 +1,5 @@
 Imports Tortenix.Xperios.Core
 Partial Public Class ConsultationEventServiceTypeViewModel
-    Inherits ListModifyItemBaseViewModel
 
 
 #Region "LookupSchoolID property: (Area)"

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Data.DBClass
 
 Partial Public Class ConsultationEventServiceTypeViewModel
-  Inherits ListModifyItemBaseViewModel
 
 #Region "Properties"
 

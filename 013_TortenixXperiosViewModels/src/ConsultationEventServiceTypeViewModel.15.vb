@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public Class ConsultationEventServiceTypeViewModel
-	Inherits ListModifyItemBaseViewModel
 
 	''' <summary>
 	''' Every setting here comes as a value property, a _Label property and a _Visible property,

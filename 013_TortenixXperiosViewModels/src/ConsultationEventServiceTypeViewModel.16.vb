@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Models
 Imports SkiaSharp
 
 Partial Public Class ConsultationEventServiceTypeViewModel
-    Inherits ListModifyItemBaseViewModel
 
     Public ReadOnly Property ServiceType_MultiActivityDiscountMaxNo_Visible As Boolean
         Get

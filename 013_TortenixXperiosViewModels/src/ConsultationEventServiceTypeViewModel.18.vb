@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class ConsultationEventServiceTypeViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "db Column Custom Formatted value get/set"
 

@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.Models
 Imports System.Threading
 
 Partial Public Class ConsultationEventServiceTypeViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "Properties"
 

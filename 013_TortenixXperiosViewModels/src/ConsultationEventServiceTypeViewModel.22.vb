@@ -8,7 +8,6 @@ Imports Tortenix.Xperios.DataProxy
 
 
 Partial Public Class ConsultationEventServiceTypeViewModel
-    Inherits ListModifyItemBaseViewModel
 
     <VSEditor("tblContact", "BlockAllCommunication")>
     Public ReadOnly Property TeacherID_BlockAllCommunication() As Boolean

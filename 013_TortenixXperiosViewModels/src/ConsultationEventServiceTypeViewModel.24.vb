@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class ConsultationEventServiceTypeViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' Fetches the eight lookup lists one after another, only on the first call. A failed reply

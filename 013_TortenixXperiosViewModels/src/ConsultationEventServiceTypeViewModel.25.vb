@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ConsultationEventServiceTypeViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "LKs"
 

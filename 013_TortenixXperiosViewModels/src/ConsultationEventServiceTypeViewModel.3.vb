@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Client
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ConsultationEventServiceTypeViewModel
-	Inherits ListModifyItemBaseViewModel
 
 	Public Property ExamSessionLK As List(Of LKExamSessionViewModel)
 		Get

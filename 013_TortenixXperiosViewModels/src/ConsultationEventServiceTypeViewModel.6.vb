@@ -8,7 +8,6 @@ Imports Tortenix.Xperios.Models
 
 #Region "auto generated"
 Partial Public Class ConsultationEventServiceTypeViewModel
-Inherits ListModifyItemBaseViewModel
 
 #Region "View Variables"
 

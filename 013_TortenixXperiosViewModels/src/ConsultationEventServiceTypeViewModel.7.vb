@@ -4,7 +4,6 @@ Imports System.Threading
 
 
 Partial Public Class ConsultationEventServiceTypeViewModel
-    Inherits Tortenix.Xperios.ViewModels.ListModifyItemBaseViewModel
 
 #Region "EventID Properties"
     ''' <summary>

@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.Models
 
 
 Partial Public Class ConsultationEventServiceTypeViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "Entity Framework:"
 #Region "EventID "

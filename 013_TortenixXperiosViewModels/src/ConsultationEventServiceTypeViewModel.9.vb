@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports System.ComponentModel
 
 Partial Public Class ConsultationEventServiceTypeViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "Models"
 

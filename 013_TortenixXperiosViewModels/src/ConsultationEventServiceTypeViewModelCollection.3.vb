@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class ConsultationEventServiceTypeViewModelCollection
-    Inherits ListBaseViewModelCollection(Of ConsultationEventServiceTypeViewModel)
 
 #Region " Lookup methods "
     ''' <summary>

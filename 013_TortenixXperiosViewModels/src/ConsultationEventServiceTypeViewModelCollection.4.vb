@@ -8,7 +8,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ConsultationEventServiceTypeViewModelCollection
-    Inherits ListBaseViewModelCollection(Of ConsultationEventServiceTypeViewModel)
 
 
     ''' <summary>

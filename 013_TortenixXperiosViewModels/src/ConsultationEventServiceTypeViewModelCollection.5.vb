@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class ConsultationEventServiceTypeViewModelCollection
-    Inherits ListBaseViewModelCollection(Of ConsultationEventServiceTypeViewModel)
 
     Public Async Function GetLookupByTeacherIDAsync(ByVal TeacherID As Guid, Optional ByVal ClearList As Boolean = True) As Task(Of ServerReplyContext)
         ' The list is emptied before the call, so if the call fails the list stays empty.

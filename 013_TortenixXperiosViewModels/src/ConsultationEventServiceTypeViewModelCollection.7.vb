@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ConsultationEventServiceTypeViewModelCollection
-    Inherits Tortenix.Xperios.Core.ListBaseViewModelCollection(Of ConsultationEventServiceTypeViewModel)
 
 #Region "Methods"
     ''' <summary>

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class ConsultationEventServiceTypeViewModelCollection
-    Inherits ListBaseViewModelCollection(Of ConsultationEventServiceTypeViewModel)
 
     Public Async Function GetItemsByStudyAsync(ByVal Study As Guid, Optional ByVal ClearList As Boolean = False) As Task(Of ServerModelListReplyContext(Of ConsultationEventServiceTypeModel))
         Dim ServerReply As ServerModelListReplyContext(Of ConsultationEventServiceTypeModel)

@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.Models
 Imports VelneNor.SDK.Models
 
 Partial Public Class ConsultationEventServiceTypeViewModelCollection
-    Inherits ListBaseViewModelCollection(Of ConsultationEventServiceTypeViewModel)
 
 #Region "Update List"
 

@@ -3,7 +3,7 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Core
 Imports Tortenix.Core.ViewModels
 
-Public Class ConsultationEventSession_DeleteConsultationEventSessionBookingsViewModel
+Public Partial Class ConsultationEventSession_DeleteConsultationEventSessionBookingsViewModel
     Inherits ListItemBaseViewModel
 
     ' Declare a specific sub type of parent ViewModelCollection:

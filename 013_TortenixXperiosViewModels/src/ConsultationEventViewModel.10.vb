@@ -11,7 +11,6 @@ Imports VelneNor.SDK.Batches
 Imports VelneNor.SDK.Imports
 
 Partial Public Class ConsultationEventViewModel
-        Inherits RecordCardBaseViewModel(Of ConsultationEventModel)
 
 #Region "Internal Types"
 

@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.InteractionService
 
 Partial Public Class ConsultationEventViewModel
-    Inherits RecordCardBaseViewModel(Of ConsultationEventModel)
 
 #Region "FilterType - Attribute"
 

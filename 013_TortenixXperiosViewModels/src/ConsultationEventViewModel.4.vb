@@ -9,7 +9,6 @@ Imports VelneNor.SDKCore
 Imports System.Text.Json
 
 Partial Public Class ConsultationEventViewModel
-    Inherits RecordCardBaseViewModel(Of ConsultationEventModel)
 
 #Region "Model Properties"
 

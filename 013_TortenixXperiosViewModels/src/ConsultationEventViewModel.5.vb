@@ -5,7 +5,6 @@ Imports VelneNor.SDK
 
 
 Partial Public Class ConsultationEventViewModel
-    Inherits RecordCardBaseViewModel(Of ConsultationEventModel)
 
 #Region "Loading Functions"
 

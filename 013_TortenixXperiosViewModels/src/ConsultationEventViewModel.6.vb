@@ -10,7 +10,6 @@ Imports VelneNor.SDKCore.LogItems
 #End Region
 
 Partial Public Class ConsultationEventViewModel
-    Inherits RecordCardBaseViewModel(Of ConsultationEventModel)
 
 #Enable Warning BC42104, BC42105, BC42106
 #Disable Warning BC42376

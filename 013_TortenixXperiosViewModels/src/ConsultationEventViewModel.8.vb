@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ConsultationEventViewModel
-    Inherits RecordCardBaseViewModel(Of ConsultationEventModel)
 
     ''' <summary>
     ''' Loads every pick list at most once per instance, but still awaits LoadLookupsCompletedAsync

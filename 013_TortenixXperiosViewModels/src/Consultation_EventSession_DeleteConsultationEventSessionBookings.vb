@@ -86,38 +86,14 @@ Public Class ConsultationEventSession_DeleteConsultationEventSessionBookingsView
 
 End Class
 
-Public Class ConsultationEventSession_DeleteConsultationEventSessionBookingsViewModel
+Public Partial Class ConsultationEventSession_DeleteConsultationEventSessionBookingsViewModel
   Inherits ListItemBaseViewModel
 #Region "Properties"
-  Public ReadOnly Property ParentCollection As ConsultationEventSession_DeleteConsultationEventSessionBookingsViewModelCollection
-    Get
-      Return DirectCast(ParentListCollection, ConsultationEventSession_DeleteConsultationEventSessionBookingsViewModelCollection)
-    End Get
-  End Property
 
-  Public Overloads Property ItemModel As ConsultationEventSession_DeleteConsultationEventSessionBookingsModel
-    Get
-      Return DirectCast(ItemModelBase, ConsultationEventSession_DeleteConsultationEventSessionBookingsModel)
-    End Get
-    Set(value As ConsultationEventSession_DeleteConsultationEventSessionBookingsModel)
-      ItemModelBase = value
-    End Set
-  End Property
 
 
 #End Region
 
-  Public Sub New(ParentCollection As ConsultationEventSession_DeleteConsultationEventSessionBookingsViewModelCollection,
-                           Attach As Boolean)
-    ' In design mode the item is not linked to a collection, so ParentCollection stays Nothing.
-    If Not Bootstrapper.IsDesignMode Then
-      Me.ParentListCollection = ParentCollection
-      Attached = Attach
-      If Attach Then Me.ParentCollection.VmList.Add(Me)
-    End If
-    ItemTypeDsc = NameOf(ConsultationEventSession_DeleteConsultationEventSessionBookings)
-    Call InitialiseViewModel()
-  End Sub
 
   Public Shared ReadOnly Property ConsultationEventSession_DeleteConsultationEventSessionBookingsViewModel_DesignMode() _
   As ConsultationEventSession_DeleteConsultationEventSessionBookingsViewModel

@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Core.Converters
 
 Partial Public Class ContactActivityViewModel
-    Inherits ViewModels.Core.ListModifyItemBaseViewModel
 
 
 #Region "Model Item"

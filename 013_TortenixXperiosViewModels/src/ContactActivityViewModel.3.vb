@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ContactActivityViewModel
-  Inherits ListModifyItemBaseViewModel
 
   Public ReadOnly Property SecureMessageSenderID_Visible As Boolean
     Get

@@ -6,7 +6,6 @@ Imports SkiaSharp
 
 
 Partial Public Class ContactActivityViewModel
-    Inherits ListModifyItemBaseViewModel
 
 
 #Region "UserID_ContactCategory_XperiosCustomer Properties"

@@ -7,7 +7,6 @@ Imports System.Text.Json
 Imports System.Web
 
 Partial Public Class ContactActivityViewModel
-    Inherits ListModifyItemBaseViewModel
 
     Public ReadOnly Property UserID_SchoolArea_Visible As Boolean
         Get

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Core.DataEnums
 Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.DataProxy
 Partial Public Class ContactActivityViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "Loading linked tables"
     Protected Friend Async Function GetLinkedTablesAsync() As Threading.Tasks.Task(Of ServerReplyContext)

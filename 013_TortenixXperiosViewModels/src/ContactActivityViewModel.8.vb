@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.Core.Utils
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class ContactActivityViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' Awaiting this guarantees the contact lookup request has finished before the caller

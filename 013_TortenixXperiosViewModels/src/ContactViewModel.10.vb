@@ -11,7 +11,6 @@ Imports VelneNorSDK.SDK
 
 
 Partial Public Class ContactViewModel
-    Inherits RecordCardBaseViewModel(Of ContactModel)
     Implements IActivityServiceViewModel
 
     Public Overrides Function SetToolBarToolTip(ToolBarItemKey As String) As String

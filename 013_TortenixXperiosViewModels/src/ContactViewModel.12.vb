@@ -9,7 +9,6 @@ Imports SkiaSharp
 Imports HtmlAgilityPack
 
 Partial Public Class ContactViewModel
-	Inherits RecordCardBaseViewModel(Of ContactModel)
 	Implements IActivityServiceViewModel
 
 #Region " Overides "

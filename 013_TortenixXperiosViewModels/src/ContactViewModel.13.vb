@@ -10,7 +10,6 @@ Imports Tortenix.Xperios.ViewModels.Abstraction
 Imports Tortenix.Xperios.ViewModels.Interfaces
 
 Partial Public Class ContactViewModel
-    Inherits RecordCardBaseViewModel(Of ContactModel)
     Implements Abstraction.IActivityServiceViewModel
 
     ''' <summary>

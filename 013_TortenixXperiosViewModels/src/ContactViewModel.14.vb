@@ -10,7 +10,6 @@ Imports Tortenix.Xperios.Models
 
 
 Partial Public Class ContactViewModel
-	Inherits RecordCardBaseViewModel(Of ContactModel)
 	Implements IActivityServiceViewModel
 
 #Region "Override: Update Event Handlers"

@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Models
 Imports VelneNor.SDK
 
 Partial Public Class ContactViewModel
-    Inherits RecordCardBaseViewModel(Of ContactModel)
     Implements IActivityServiceViewModel
 
 #Region "Public Methods and Functions"

@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ContactViewModel
-    Inherits RecordCardBaseViewModel(Of ContactModel)
     Implements IActivityServiceViewModel
 
     Public Overrides Async Function TabIndexChangedAsync(TabIndex As Integer) As Task

@@ -11,7 +11,6 @@ Imports VelneNor.SDK
 
 Partial Public Class ContactViewModel
 
-    Inherits RecordCardBaseViewModel(Of ContactModel)
     Implements IActivityServiceViewModel
 
 #Region "Consent Properties"

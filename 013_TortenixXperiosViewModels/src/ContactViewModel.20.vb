@@ -7,7 +7,6 @@ Imports SkiaSharp
 Imports VelneNor.Sdk.Files
 
 Partial Public Class ContactViewModel
-    Inherits RecordCardBaseViewModel(Of ContactModel)
     Implements IActivityServiceViewModel
 
 

@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.Models
 
 
 Partial Public Class ContactViewModel
-    Inherits RecordCardBaseViewModel(Of ContactModel)
     Implements IActivityServiceViewModel
 
 #Region "Xperios"

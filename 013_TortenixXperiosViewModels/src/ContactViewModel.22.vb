@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ContactViewModel
-    Inherits RecordCardBaseViewModel(Of Models.ContactModel)
     Implements IActivityServiceViewModel
 
     Private Async Function LoadCustomerAsync() As Task

@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Models
 
 
 Partial Public Class ContactViewModel
-    Inherits Tortenix.Xperios.ViewModels.RecordCardBaseViewModel(Of Models.ContactModel)
     Implements Tortenix.Xperios.ViewModels.IActivityServiceViewModel
 
 

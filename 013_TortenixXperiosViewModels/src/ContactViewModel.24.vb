@@ -9,7 +9,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.ViewModels.ContactAssociationViewModel
 
 Partial Public Class ContactViewModel
-    Inherits RecordCardBaseViewModel(Of ContactModel)
     Implements IActivityServiceViewModel
 #Region "Enumerators"
     ' The tab indexes are the models that are linked / related to contact

@@ -9,7 +9,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Client
 Imports Tortenix.Xperios.Core
 Partial Public Class ContactViewModel
-    Inherits Tortenix.Xperios.ViewModels.RecordCardBaseViewModel(Of ContactModel)
 
     ''' <summary>
     ''' Each field on this card follows the same pattern: a value property plus _Label, _Visible and

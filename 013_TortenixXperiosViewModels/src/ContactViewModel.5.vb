@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Services
 
 Partial Public Class ContactViewModel
-  Inherits RecordCardBaseViewModel(Of ContactModel)
   Implements IActivityServiceViewModel
 
 
@@ -800,10 +799,6 @@ Partial Public Class ContactViewModel
     End Set
   End Property
 
-  Public Enum ContactDisplayModeEnum
-    ViewMode
-    EditMode
-  End Enum
   Public Property ContactDisplayMode As ContactDisplayModeEnum
     Get
       Return m_ContactDisplayMode

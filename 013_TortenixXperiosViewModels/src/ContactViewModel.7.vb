@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Models.XperiosEnums
 
 
 Partial Public Class ContactViewModel
-    Inherits RecordCardBaseViewModel(Of ContactModel)
     Implements IActivityServiceViewModel
 
 #Region "Child Collection/Object Properties"

@@ -8,7 +8,6 @@ Imports Tortenix.Xperios.Models
 #End Region
 
 Partial Public Class ContactViewModel
-    Inherits Tortenix.Xperios.ViewModels.RecordCardBaseViewModel(Of Tortenix.Xperios.Models.ContactModel)
     Implements IActivityServiceViewModel
 
 #Region " Tortenix.Xperios.ViewModels.RecordCardBaseViewModel "

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Core.DataEnums
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ContactViewModel
-  Inherits RecordCardBaseViewModel(Of ContactModel)
   Implements IActivityServiceViewModel
 
   Private Async Function LoadCentreAsync() As Task

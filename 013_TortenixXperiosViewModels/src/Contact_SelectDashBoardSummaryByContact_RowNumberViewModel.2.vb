@@ -10,65 +10,15 @@ Imports Tortenix.Xperios.Shared.ViewModels
 ''' label, a visibility rule, a tooltip, and for dates a formatted string. All values are read
 ''' from and written to ItemModel, and every getter tolerates a missing ItemModel.
 ''' </summary>
-Public Class Contact_SelectDashBoardSummaryByContact_RowNumberViewModel
+Public Partial Class Contact_SelectDashBoardSummaryByContact_RowNumberViewModel
     Inherits ListItemBaseViewModel
 
 #Region "Parent Collection"
-    Public Sub New(ParentCollection As Contact_SelectDashBoardSummaryByContact_RowNumberViewModelCollection, Attach As Boolean)
 
-        ' In design mode the parent is never set and the item is never added to a list.
-        ' ParentCollection and both parent view-model properties then return Nothing.
-        If Not Bootstrapper.IsDesignMode Then
-
-
-            ' The parent is stored even when Attach is False, so a detached item can still
-            ' reach the parent's view models.
-            MyBase.ParentListCollection = ParentCollection
-
-            Me.Attached = Attach    'Track whether the VM is Attached to the Collection
-            ' Only attached items are added to VmList. A detached item refers to its parent,
-            ' but the parent's list does not contain it.
-            If Attach Then
-                Me.ParentCollection.VmList.Add(Me)  'And Add it to the Collection
-            End If
-
-        End If
-
-        ' This is set outside the design-mode check, so design-time instances get the same
-        ' item type text.
-        Me.ItemTypeDsc = "Contact_SelectDashBoardSummaryByContact_RowNumbers"
-
-        ' This runs last, after the item has been added to VmList, so the list already holds
-        ' the item while it initialises.
-        InitialiseViewModel()
-
-    End Sub
-
-    ''' <summary>
-    ''' This shadows the base property and returns ParentListCollection typed as this row's
-    ''' collection. The value lives in the base class.
-    ''' </summary>
-    Public Shadows ReadOnly Property ParentCollection As Contact_SelectDashBoardSummaryByContact_RowNumberViewModelCollection
-        Get
-            Return MyBase.ParentListCollection
-        End Get
-    End Property
 #End Region
 
 #Region "Custom User Code for Raising EQWBs (3)"
 
-    ''' <summary>
-    ''' This shadows the base with a typed view. Storage stays in ItemModelBase, so setting
-    ''' either one changes both.
-    ''' </summary>
-    Public Shadows Property ItemModel As Contact_SelectDashBoardSummaryByContact_RowNumberModel
-        Get
-            Return MyBase.ItemModelBase
-        End Get
-        Set(value As Contact_SelectDashBoardSummaryByContact_RowNumberModel)
-            MyBase.ItemModelBase = value
-        End Set
-    End Property
 #End Region
 
 #Region "Custom Internal Functions and Subs"
@@ -2104,23 +2054,7 @@ Public Class Contact_SelectDashBoardSummaryByContact_RowNumberViewModel
 
 #Region "Parent View Models"
 
-    Public ReadOnly Property ParentUpdateableViewModel As IUpdateableViewModel
-        Get
-            ' Returns Nothing when there is no parent collection, which is always the case in
-            ' design mode because the constructor skips setting it.
-            If ParentCollection Is Nothing Then Return Nothing Else Return ParentCollection.ParentUpdateableViewModel
 
-        End Get
-    End Property
-
-    Public ReadOnly Property ParentContainerViewModel As IContainerViewModel
-        Get
-            ' Returns Nothing when there is no parent collection, as for
-            ' ParentUpdateableViewModel.
-            If ParentCollection Is Nothing Then Return Nothing Else Return ParentCollection.ParentContainerViewModel
-
-        End Get
-    End Property
 
 #End Region
 

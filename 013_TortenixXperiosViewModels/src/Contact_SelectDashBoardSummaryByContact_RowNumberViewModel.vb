@@ -92,7 +92,7 @@ End Class
 ''' <summary>
 ''' Contact_SelectDashBoardSummaryByContact_RowNumberViewModel Item
 ''' </summary>
-Public Class Contact_SelectDashBoardSummaryByContact_RowNumberViewModel
+Public Partial Class Contact_SelectDashBoardSummaryByContact_RowNumberViewModel
     Inherits ListItemBaseViewModel
 
 #Region "Variables"

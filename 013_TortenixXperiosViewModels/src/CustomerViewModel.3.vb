@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models.CustomerModel
 
 Partial Public Class CustomerViewModel
-    Inherits RecordCardBaseViewModel(Of Global.Tortenix.Xperios.Models.CustomerModel)
 
 #Region "LK Customer"
 

@@ -5,7 +5,6 @@ Imports System.Threading.Tasks
 Imports Tortenix.Xperios.Client
 
 Partial Public Class CustomerViewModel
-    Inherits ViewModels.RecordCardBaseViewModel(Of Models.CustomerModel)
     Implements ViewModels.IContactTypeViewModel
 
 #Region "Properties"

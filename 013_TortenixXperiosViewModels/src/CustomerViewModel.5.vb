@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.DataProxy
 Partial Public Class CustomerViewModel
-    Inherits RecordCardBaseViewModel(Of CustomerModel)
     Implements IContactTypeViewModel
 
 #Region "Initialization and Loading"

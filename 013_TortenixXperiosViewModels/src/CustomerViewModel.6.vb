@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class CustomerViewModel
-    Inherits RecordCardBaseViewModel(Of CustomerModel)
     Implements IContactTypeViewModel
 
     ''' <summary>

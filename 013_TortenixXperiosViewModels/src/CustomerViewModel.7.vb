@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class CustomerViewModel
-    Inherits RecordCardBaseViewModel(Of CustomerModel)
     Implements IContactTypeViewModel
 
     Public Overrides Async Function ProcessCommandAsync(Param As Object) As Task(Of CommandReplyContext)

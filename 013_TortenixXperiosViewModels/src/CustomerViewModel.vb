@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports SkiaSharp
 
 Partial Public Class CustomerViewModel
-    Inherits RecordCardBaseViewModel(Of Models.CustomerModel)
     Implements IContactTypeViewModel
 
     ''' <summary>

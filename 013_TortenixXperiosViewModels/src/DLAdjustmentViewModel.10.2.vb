@@ -3,7 +3,6 @@ Imports Tortenix.Core.ViewModels
 Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class DLAdjustmentViewModel
-	Inherits ContactLedgerViewModel
 
 #Region "BEGIN Field:  Debtor_DebtAllowanceDate"
 
@@ -665,145 +664,21 @@ Partial Public Class DLAdjustmentViewModel
 
 #Region "BEGIN Field:  Debtor_DDSubmittedDate"
 
-	<VSEditor("tblDebtor", "DDSubmittedDate")> _
-	Public Overloads ReadOnly Property Debtor_DDSubmittedDate As Date?
-		Get
-            If Bootstrapper.IsDesignMode = True Then Return CDate("01-Jan-2000")
-			If Me.Debtor_DebtorLK Is Nothing Then Return Nothing
-			Return Me.Debtor_DebtorLK.DDSubmittedDate
-		End Get
-	End Property
 
-	Public ReadOnly Property Debtor_DDSubmittedDate_Formatted As String
-		Get
-			Dim sOut As String = ""
-			If Me.UserGetFormattedValue("Debtor_DDSubmittedDate", sOut) = False Then
-				' With no submitted date the text is empty, even when a submitted amount exists.
-				If Me.Debtor_DDSubmittedDate Is Nothing Then
-					sOut = ""
-				Else
-					sOut = String.Format(System.Threading.Thread.CurrentThread.CurrentUICulture, "{0:dd-MMM-yy}", CDate(Me.Debtor_DDSubmittedDate))
-				End If
-				End If
-			Return sOut
-		End Get
-	End Property
 
-	Public ReadOnly Property Debtor_DDSubmittedDate_Label As String
-		Get
-			Dim sOut As String = ""
-			If Me.UserGetLabelDsc("Debtor_DDSubmittedDate", sOut) = False Then
-				sOut = XperiosLanguage.GetLanguageString("DDSubmittedDate", "DDSubmitted Date")
-			End If
-			Return sOut
-		End Get
-	End Property
 
-	Public ReadOnly Property Debtor_DDSubmittedDate_Visible As Boolean
-		Get
-			Dim mCheckVisibility As TortenixCoreEnums.CheckVisibilityEnum = [UserCodeCheckVisibility]("Debtor_DDSubmittedDate")
-			Select Case mCheckVisibility
-			Case TortenixCoreEnums.CheckVisibilityEnum.AlwaysHidden
-				Return False
-			Case TortenixCoreEnums.CheckVisibilityEnum.AlwaysVisible
-				Return True
-			Case TortenixCoreEnums.CheckVisibilityEnum.VisibleIfData
-				If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.ReadMode Then
-					If Me.Debtor_DDSubmittedDate Is Nothing Then Return False
-					Return True
-				Else
-					Return True
-				End If
-			End Select
-			Return False
-		End Get
-	End Property
 #End Region
 
 #Region "BEGIN Field:  Debtor_GiftAidAgreementDate"
 
-	<VSEditor("tblDebtor", "GiftAidAgreementDate")> _
-	Public Overloads ReadOnly Property Debtor_GiftAidAgreementDate As Date?
-		Get
-            If Bootstrapper.IsDesignMode = True Then Return CDate("01-Jan-2000")
-			If Me.Debtor_DebtorLK Is Nothing Then Return Nothing
-			Return Me.Debtor_DebtorLK.GiftAidAgreementDate
-		End Get
-	End Property
 
-	Public ReadOnly Property Debtor_GiftAidAgreementDate_Formatted As String
-		Get
-			Dim sOut As String = ""
-			If Me.UserGetFormattedValue("Debtor_GiftAidAgreementDate", sOut) = False Then
-				If Me.Debtor_GiftAidAgreementDate Is Nothing Then
-					sOut = ""
-				Else
-					sOut = String.Format(System.Threading.Thread.CurrentThread.CurrentUICulture, "{0:dd-MMM-yy}", CDate(Me.Debtor_GiftAidAgreementDate))
-				End If
-				End If
-			Return sOut
-		End Get
-	End Property
 
-	Public ReadOnly Property Debtor_GiftAidAgreementDate_Label As String
-		Get
-			Dim sOut As String = ""
-			If Me.UserGetLabelDsc("Debtor_GiftAidAgreementDate", sOut) = False Then
-				sOut = XperiosLanguage.GetLanguageString("GiftAidAgreementDate", "Gift Aid Agreement Date")
-			End If
-			Return sOut
-		End Get
-	End Property
 
-	Public ReadOnly Property Debtor_GiftAidAgreementDate_Visible As Boolean
-		Get
-			Dim mCheckVisibility As TortenixCoreEnums.CheckVisibilityEnum = [UserCodeCheckVisibility]("Debtor_GiftAidAgreementDate")
-			Select Case mCheckVisibility
-			Case TortenixCoreEnums.CheckVisibilityEnum.AlwaysHidden
-				Return False
-			Case TortenixCoreEnums.CheckVisibilityEnum.AlwaysVisible
-				Return True
-			Case TortenixCoreEnums.CheckVisibilityEnum.VisibleIfData
-				If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.ReadMode Then
-					If Me.Debtor_GiftAidAgreementDate Is Nothing Then Return False
-					Return True
-				Else
-					Return True
-				End If
-			End Select
-			Return False
-		End Get
-	End Property
 #End Region
 
 #Region "BEGIN Field:  Debtor_LastPaymentReminder"
 
-	<VSEditor("tblDebtor", "LastPaymentReminder")> _
-	Public Overloads ReadOnly Property Debtor_LastPaymentReminder As Date?
-		Get
-            If Bootstrapper.IsDesignMode = True Then Return CDate("01-Jan-2000")
-			If Me.Debtor_DebtorLK Is Nothing Then Return Nothing
-			Return Me.Debtor_DebtorLK.LastPaymentReminder
-		End Get
-	End Property
 
-	Public ReadOnly Property Debtor_LastPaymentReminder_Formatted As String
-		Get
-			Dim sOut As String = ""
-			' A user formatting override replaces the computed date text entirely when
-			' UserGetFormattedValue returns True.
-			If Me.UserGetFormattedValue("Debtor_LastPaymentReminder", sOut) = False Then
-				If Me.Debtor_LastPaymentReminder Is Nothing Then
-					sOut = ""
-				Else
-					' Formatted like the other dates: culture-specific month abbreviation and a
-					' two-digit year.
-					sOut = String.Format(System.Threading.Thread.CurrentThread.CurrentUICulture, "{0:dd-MMM-yy}", CDate(Me.Debtor_LastPaymentReminder))
-				End If
-				End If
-			Return sOut
-		End Get
-	End Property
 
 #End Region
 

@@ -6,8 +6,7 @@ Imports Tortenix.Xperios.Core
 ''' through the field's key. Every read uses ?., so a missing debtor record gives Nothing for dates
 ''' and text, 0 for amounts and False for Individual, instead of throwing.
 ''' </summary>
-Public Class DLAdjustmentViewModel
-    Inherits ContactLedgerViewModel
+Public Partial Class DLAdjustmentViewModel
 
 #Region "LKDebtorViewModel\Debtor"
 

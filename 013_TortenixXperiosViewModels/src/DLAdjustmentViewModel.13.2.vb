@@ -7,305 +7,31 @@ Imports Tortenix.Xperios.Shared.ViewModels
 Imports Zendevio.ViewModels
 
 Partial Public Class DLAdjustmentViewModel
-    Inherits ContactLedgerViewModel
 
-    ''' <summary>
-    ''' Every _Visible property here follows this rule. False and True are user overrides that win
-    ''' outright. Dependent shows the field in every mode except View, where it shows only when the
-    ''' field holds a value. Any other result hides the field.
-    ''' </summary>
-    Public ReadOnly Property DiscountCodeID_NoOfUses_Visible As Boolean
-        Get
-            Select Case Me.UserCodeCheckVisibility("DiscountCodeID_NoOfUses")
-                Case TortenixCoreEnums.CheckVisibilityEnum.False
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.True
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Dependent
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
-                        ' Zero counts as empty, so under Dependent a zero count is hidden in View
-                        ' mode.
-                        If Me.DiscountCodeID_NoOfUses = 0 Then Return False Else Return True
-                    End If
-                    Return True
-            End Select
-            Return False
-        End Get
-    End Property
 
-    <VSEditor("tblDiscountCode", "NoUsed")>
-    Public ReadOnly Property DiscountCodeID_NoUsed As Integer
-        Get
-            ' In design mode a sample value is returned, so no discount code needs to be loaded. A
-            ' non-zero sample also keeps this field visible under Dependent in View mode.
-            If Bootstrapper.IsDesignMode = True Then Return 1
-            Return DiscountCodeID_DiscountCodeLK?.NoUsed
-        End Get
-    End Property
 
-    Public ReadOnly Property DiscountCodeID_NoUsed_Label As String
-        Get
-            ' Label order: a user-defined label for this field wins. Otherwise the language string
-            ' for the key is used, with the given text passed as its default. Every _Label
-            ' property here follows this order.
-            Dim LabelDsc As String = ""
-            If Me.UserGetLabelDsc("DiscountCodeID_NoUsed", LabelDsc) = True Then Return LabelDsc
-            Return XperiosLanguage.GetLanguageString("NoUsed", "No Used")
-        End Get
-    End Property
 
-    Public ReadOnly Property DiscountCodeID_NoUsed_Visible As Boolean
-        Get
-            Select Case Me.UserCodeCheckVisibility("DiscountCodeID_NoUsed")
-                Case TortenixCoreEnums.CheckVisibilityEnum.False
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.True
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Dependent
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
-                        If Me.DiscountCodeID_NoUsed = 0 Then Return False Else Return True
-                    End If
-                    Return True
-            End Select
-            Return False
-        End Get
-    End Property
 
-    <VSEditor("tblDiscountCode", "Email", MaxLength:=100)>
-    Public ReadOnly Property DiscountCodeID_Email As String
-        Get
-            If Bootstrapper.IsDesignMode = True Then Return "(Email Value)"
-            Return DiscountCodeID_DiscountCodeLK?.Email
-        End Get
-    End Property
 
-    Public ReadOnly Property DiscountCodeID_Email_Label As String
-        Get
-            Dim LabelDsc As String = ""
-            If Me.UserGetLabelDsc("DiscountCodeID_Email", LabelDsc) = True Then Return LabelDsc
-            Return XperiosLanguage.GetLanguageString("Email", "Email")
-        End Get
-    End Property
 
-    Public ReadOnly Property DiscountCodeID_Email_Visible As Boolean
-        Get
-            Select Case Me.UserCodeCheckVisibility("DiscountCodeID_Email")
-                Case TortenixCoreEnums.CheckVisibilityEnum.False
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.True
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Dependent
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
-                        ' In Visual Basic, comparing a string to "" with = also matches Nothing.
-                        ' So a missing discount code hides the field in View mode, just as a blank
-                        ' email does.
-                        If Me.DiscountCodeID_Email = "" Then Return False Else Return True
-                    End If
-                    Return True
-            End Select
-            Return False
-        End Get
-    End Property
 
-    <VSEditor("tblDiscountCode", "ServiceType")>
-    Public ReadOnly Property DiscountCodeID_ServiceType As Guid?
-        Get
-            If Bootstrapper.IsDesignMode = True Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Return DiscountCodeID_DiscountCodeLK?.ServiceType
-        End Get
-    End Property
 
-    Public ReadOnly Property DiscountCodeID_ServiceType_Label As String
-        Get
-            Dim LabelDsc As String = ""
-            If Me.UserGetLabelDsc("DiscountCodeID_ServiceType", LabelDsc) = True Then Return LabelDsc
-            Return XperiosLanguage.GetLanguageString("ServiceType", "Service Type")
-        End Get
-    End Property
 
-    Public ReadOnly Property DiscountCodeID_ServiceType_Visible As Boolean
-        Get
-            Select Case Me.UserCodeCheckVisibility("DiscountCodeID_ServiceType")
-                Case TortenixCoreEnums.CheckVisibilityEnum.False
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.True
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Dependent
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
-                        ' For these Guid? fields only Nothing counts as empty. Any Guid value
-                        ' keeps the field visible.
-                        If Me.DiscountCodeID_ServiceType Is Nothing Then Return False Else Return True
-                    End If
-                    Return True
-            End Select
-            Return False
-        End Get
-    End Property
 
-    <VSEditor("tblDiscountCode", "ActivitySection")>
-    Public ReadOnly Property DiscountCodeID_ActivitySection As Guid?
-        Get
-            If Bootstrapper.IsDesignMode = True Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Return DiscountCodeID_DiscountCodeLK?.ActivitySection
-        End Get
-    End Property
 
-    Public ReadOnly Property DiscountCodeID_ActivitySection_Label As String
-        Get
-            Dim LabelDsc As String = ""
-            If Me.UserGetLabelDsc("DiscountCodeID_ActivitySection", LabelDsc) = True Then Return LabelDsc
-            Return XperiosLanguage.GetLanguageString("ActivitySection", "Activity Section")
-        End Get
-    End Property
 
-    Public ReadOnly Property DiscountCodeID_ActivitySection_Visible As Boolean
-        Get
-            Select Case Me.UserCodeCheckVisibility("DiscountCodeID_ActivitySection")
-                Case TortenixCoreEnums.CheckVisibilityEnum.False
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.True
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Dependent
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
-                        If Me.DiscountCodeID_ActivitySection Is Nothing Then Return False Else Return True
-                    End If
-                    Return True
-            End Select
-            Return False
-        End Get
-    End Property
 
-    <VSEditor("tblDiscountCode", "ActivityLevel")>
-    Public ReadOnly Property DiscountCodeID_ActivityLevel As Guid?
-        Get
-            If Bootstrapper.IsDesignMode = True Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Return DiscountCodeID_DiscountCodeLK?.ActivityLevel
-        End Get
-    End Property
 
-    Public ReadOnly Property DiscountCodeID_ActivityLevel_Label As String
-        Get
-            Dim LabelDsc As String = ""
-            If Me.UserGetLabelDsc("DiscountCodeID_ActivityLevel", LabelDsc) = True Then Return LabelDsc
-            Return XperiosLanguage.GetLanguageString("ActivityLevel", "Activity Level")
-        End Get
-    End Property
 
-    Public ReadOnly Property DiscountCodeID_ActivityLevel_Visible As Boolean
-        Get
-            Select Case Me.UserCodeCheckVisibility("DiscountCodeID_ActivityLevel")
-                Case TortenixCoreEnums.CheckVisibilityEnum.False
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.True
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Dependent
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
-                        If Me.DiscountCodeID_ActivityLevel Is Nothing Then Return False Else Return True
-                    End If
-                    Return True
-            End Select
-            Return False
-        End Get
-    End Property
 
-    <VSEditor("tblDiscountCode", "Audition")>
-    Public ReadOnly Property DiscountCodeID_Audition As Guid?
-        Get
-            If Bootstrapper.IsDesignMode = True Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Return DiscountCodeID_DiscountCodeLK?.Audition
-        End Get
-    End Property
 
-    Public ReadOnly Property DiscountCodeID_Audition_Label As String
-        Get
-            Dim LabelDsc As String = ""
-            If Me.UserGetLabelDsc("DiscountCodeID_Audition", LabelDsc) = True Then Return LabelDsc
-            Return XperiosLanguage.GetLanguageString("Audition", "Audition")
-        End Get
-    End Property
 
-    Public ReadOnly Property DiscountCodeID_Audition_Visible As Boolean
-        Get
-            Select Case Me.UserCodeCheckVisibility("DiscountCodeID_Audition")
-                Case TortenixCoreEnums.CheckVisibilityEnum.False
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.True
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Dependent
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
-                        If Me.DiscountCodeID_Audition Is Nothing Then Return False Else Return True
-                    End If
-                    Return True
-            End Select
-            Return False
-        End Get
-    End Property
 
-    <VSEditor("tblDiscountCode", "ExamSession")>
-    Public ReadOnly Property DiscountCodeID_ExamSession As Guid?
-        Get
-            If Bootstrapper.IsDesignMode = True Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Return DiscountCodeID_DiscountCodeLK?.ExamSession
-        End Get
-    End Property
 
-    Public ReadOnly Property DiscountCodeID_ExamSession_Label As String
-        Get
-            Dim LabelDsc As String = ""
-            If Me.UserGetLabelDsc("DiscountCodeID_ExamSession", LabelDsc) = True Then Return LabelDsc
-            Return XperiosLanguage.GetLanguageString("ExamSession", "Exam Session")
-        End Get
-    End Property
 
-    Public ReadOnly Property DiscountCodeID_ExamSession_Visible As Boolean
-        Get
-            Select Case Me.UserCodeCheckVisibility("DiscountCodeID_ExamSession")
-                Case TortenixCoreEnums.CheckVisibilityEnum.False
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.True
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Dependent
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
-                        If Me.DiscountCodeID_ExamSession Is Nothing Then Return False Else Return True
-                    End If
-                    Return True
-            End Select
-            Return False
-        End Get
-    End Property
 
-    <VSEditor("tblDiscountCode", "EventID")>
-    Public ReadOnly Property DiscountCodeID_EventID As Guid?
-        Get
-            If Bootstrapper.IsDesignMode = True Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Return DiscountCodeID_DiscountCodeLK?.EventID
-        End Get
-    End Property
 
-    Public ReadOnly Property DiscountCodeID_EventID_Label As String
-        Get
-            Dim LabelDsc As String = ""
-            If Me.UserGetLabelDsc("DiscountCodeID_EventID", LabelDsc) = True Then Return LabelDsc
-            Return XperiosLanguage.GetLanguageString("EventID", "Event ID")
-        End Get
-    End Property
 
-    Public ReadOnly Property DiscountCodeID_EventID_Visible As Boolean
-        Get
-            Select Case Me.UserCodeCheckVisibility("DiscountCodeID_EventID")
-                Case TortenixCoreEnums.CheckVisibilityEnum.False
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.True
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Dependent
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
-                        If Me.DiscountCodeID_EventID Is Nothing Then Return False Else Return True
-                    End If
-                    Return True
-            End Select
-            Return False
-        End Get
-    End Property
 
     <VSEditor("tblDiscountCode", "Archive")>
     Public ReadOnly Property DiscountCodeID_Archive As Boolean
@@ -315,32 +41,7 @@ Partial Public Class DLAdjustmentViewModel
         End Get
     End Property
 
-    Public ReadOnly Property DiscountCodeID_Archive_Label As String
-        Get
-            Dim LabelDsc As String = ""
-            If Me.UserGetLabelDsc("DiscountCodeID_Archive", LabelDsc) = True Then Return LabelDsc
-            Return XperiosLanguage.GetLanguageString("Archive", "Archive")
-        End Get
-    End Property
 
-    Public ReadOnly Property DiscountCodeID_Archive_Visible As Boolean
-        Get
-            Select Case Me.UserCodeCheckVisibility("DiscountCodeID_Archive")
-                Case TortenixCoreEnums.CheckVisibilityEnum.False
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.True
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Dependent
-                    ' Under Dependent the archive flag is shown in every mode, View included,
-                    ' whatever its value. The ledger code archive flag below follows the same
-                    ' rule.
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
-                    End If
-                    Return True
-            End Select
-            Return False
-        End Get
-    End Property
 
     Public Property LedgerCode_LedgerCodeLK As LKLedgerCodeViewModel
         Get
@@ -406,152 +107,17 @@ Partial Public Class DLAdjustmentViewModel
         End Get
     End Property
 
-    <VSEditor("tblLedgerCode", "LedgerCodeDsc", MaxLength:=50)>
-    Public ReadOnly Property LedgerCode_LedgerCodeDsc As String
-        Get
-            If Bootstrapper.IsDesignMode = True Then Return "(LedgerCodeDsc Value)"
-            Return LedgerCode_LedgerCodeLK?.LedgerCodeDsc
-        End Get
-    End Property
 
-    Public ReadOnly Property LedgerCode_LedgerCodeDsc_Label As String
-        Get
-            Dim LabelDsc As String = ""
-            If Me.UserGetLabelDsc("LedgerCode_LedgerCodeDsc", LabelDsc) = True Then Return LabelDsc
-            Return XperiosLanguage.GetLanguageString("LedgerCodeDsc", "Ledger Code")
-        End Get
-    End Property
 
-    Public ReadOnly Property LedgerCode_LedgerCodeDsc_Visible As Boolean
-        Get
-            Select Case Me.UserCodeCheckVisibility("LedgerCode_LedgerCodeDsc")
-                Case TortenixCoreEnums.CheckVisibilityEnum.False
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.True
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Dependent
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
-                        ' As with the email, both Nothing and "" hide this field in View mode.
-                        If Me.LedgerCode_LedgerCodeDsc = "" Then Return False Else Return True
-                    End If
-                    Return True
-            End Select
-            Return False
-        End Get
-    End Property
 
-    <VSEditor("tblLedgerCode", "LedgerCodeRef", MaxLength:=50)>
-    Public ReadOnly Property LedgerCode_LedgerCodeRef As String
-        Get
-            If Bootstrapper.IsDesignMode = True Then Return "(LedgerCodeRef Value)"
-            Return LedgerCode_LedgerCodeLK?.LedgerCodeRef
-        End Get
-    End Property
 
-    Public ReadOnly Property LedgerCode_LedgerCodeRef_Label As String
-        Get
-            Dim LabelDsc As String = ""
-            If Me.UserGetLabelDsc("LedgerCode_LedgerCodeRef", LabelDsc) = True Then Return LabelDsc
-            Return XperiosLanguage.GetLanguageString("LedgerCodeRef", "Ledger Code Ref")
-        End Get
-    End Property
 
-    Public ReadOnly Property LedgerCode_LedgerCodeRef_Visible As Boolean
-        Get
-            Select Case Me.UserCodeCheckVisibility("LedgerCode_LedgerCodeRef")
-                Case TortenixCoreEnums.CheckVisibilityEnum.False
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.True
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Dependent
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
-                        If Me.LedgerCode_LedgerCodeRef = "" Then Return False Else Return True
-                    End If
-                    Return True
-            End Select
-            Return False
-        End Get
-    End Property
 
-    <VSEditor("tblLedgerCode", "LedgerCodeType")>
-    Public ReadOnly Property LedgerCode_LedgerCodeType As Integer
-        Get
-            ' The sample value 10 makes the designer show "Asset" for the formatted type.
-            If Bootstrapper.IsDesignMode = True Then Return 10
-            Return LedgerCode_LedgerCodeLK?.LedgerCodeType
-        End Get
-    End Property
 
-    Public ReadOnly Property LedgerCode_LedgerCodeType_Formatted As String
-        Get
-            Dim formattedValue As String = ""
-            If Me.UserGetFormattedValue("LedgerCode_LedgerCodeType", formattedValue) = True Then Return formattedValue
-            ' Example: type 10 gives "Asset" and 60 gives "Income". Any other value, 0 included,
-            ' gives "". A user-formatted value for this field overrides both.
-            Select Case Me.LedgerCode_LedgerCodeType
-                Case 10 : Return "Asset"
-                Case 60 : Return "Income"
-            End Select
-            Return ""
-        End Get
-    End Property
 
-    Public ReadOnly Property LedgerCode_LedgerCodeType_Label As String
-        Get
-            Dim LabelDsc As String = ""
-            If Me.UserGetLabelDsc("LedgerCode_LedgerCodeType", LabelDsc) = True Then Return LabelDsc
-            Return XperiosLanguage.GetLanguageString("LedgerCodeType", "Ledger Code Type")
-        End Get
-    End Property
 
-    Public ReadOnly Property LedgerCode_LedgerCodeType_Visible As Boolean
-        Get
-            Select Case Me.UserCodeCheckVisibility("LedgerCode_LedgerCodeType")
-                Case TortenixCoreEnums.CheckVisibilityEnum.False
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.True
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Dependent
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
-                        ' A type of 0 counts as empty, so under Dependent it is hidden in View
-                        ' mode.
-                        If Me.LedgerCode_LedgerCodeType = 0 Then Return False Else Return True
-                    End If
-                    Return True
-            End Select
-            Return False
-        End Get
-    End Property
 
-    Public ReadOnly Property LedgerCode_LedgerCodeType_Asset_Visible As Boolean
-        Get
-            Select Case Me.UserCodeCheckVisibility("LedgerCode_LedgerCodeType_Asset")
-                Case TortenixCoreEnums.CheckVisibilityEnum.False
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.True
-                    Return True
-                ' Under Dependent the Asset option is shown in every mode. The Income option below
-                ' follows the same rule.
-                Case TortenixCoreEnums.CheckVisibilityEnum.Dependent
-                    Return True
-            End Select
-            Return False
-        End Get
-    End Property
 
-    Public ReadOnly Property LedgerCode_LedgerCodeType_Income_Visible As Boolean
-        Get
-            Select Case Me.UserCodeCheckVisibility("LedgerCode_LedgerCodeType_Income")
-                Case TortenixCoreEnums.CheckVisibilityEnum.False
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.True
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Dependent
-                    Return True
-            End Select
-            Return False
-        End Get
-    End Property
 
     <VSEditor("tblLedgerCode", "Archive")>
     Public ReadOnly Property LedgerCode_Archive As Boolean
@@ -561,38 +127,8 @@ Partial Public Class DLAdjustmentViewModel
         End Get
     End Property
 
-    Public ReadOnly Property LedgerCode_Archive_Label As String
-        Get
-            Dim LabelDsc As String = ""
-            If Me.UserGetLabelDsc("LedgerCode_Archive", LabelDsc) = True Then Return LabelDsc
-            Return XperiosLanguage.GetLanguageString("Archive", "Archive")
-        End Get
-    End Property
 
-    Public ReadOnly Property LedgerCode_Archive_Visible As Boolean
-        Get
-            Select Case Me.UserCodeCheckVisibility("LedgerCode_Archive")
-                Case TortenixCoreEnums.CheckVisibilityEnum.False
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.True
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Dependent
-                    If Me.ViewMode = ViewModeEnum.View Then
-                    End If
-                    Return True
-            End Select
-            Return False
-        End Get
-    End Property
 
-    ''' <summary>
-    ''' This loads by AccountID, not PupilID, so AccountID must hold a value whenever
-    ''' EnsureAccountLkLoaded is set, because .Value on an empty nullable throws
-    ''' InvalidOperationException. With no loader set, the task completes without doing anything.
-    ''' </summary>
-    Public Async Function EnsurePupilID_PupilLKLoadedAsync() As Task
-        If Me.EnsureAccountLkLoaded IsNot Nothing Then Await Me.EnsureAccountLkLoaded.EnsureLoadedAsync(Me.AccountID.Value, True)
-    End Function
 
     Public Property PupilID_PupilLK As LKPupilViewModel
         Get

@@ -8,8 +8,7 @@ Imports Tortenix.Xperios.Core
 ''' property name. If a property is renamed and its key is left alone, or the reverse, the two
 ''' stop matching any stored override.
 ''' </summary>
-Public Class DLAdjustmentViewModel
-    Inherits ContactLedgerViewModel
+Public Partial Class DLAdjustmentViewModel
 
     <VSEditor("tblDiscountCode", "ActivityLevel")>
     Public ReadOnly Property DiscountCodeID_ActivityLevel() As Guid?
@@ -485,14 +484,6 @@ Public Class DLAdjustmentViewModel
         End Get
     End Property
 
-    ''' <summary>
-    ''' Returns an already-completed task, so awaiting it loads nothing. The pupil properties
-    ''' below read whatever PupilID_PupilLK holds when they are evaluated. They give Nothing, 0
-    ''' or False when it is not set.
-    ''' </summary>
-    Public Function EnsurePupilID_PupilLKLoadedAsync() As Task
-        Return Task.CompletedTask
-    End Function
 
     <VSEditor("tblPupil", "PupilNo")>
     Public ReadOnly Property PupilID_PupilNo() As Integer

@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class DLAdjustmentViewModel
-    Inherits ContactLedgerViewModel
 
 #Region "Generated Fields / Properties.  FROM DISTRICT LOOKUP TABLES"
 

@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.TortenixCoreEnums
 Imports Tortenix.Xperios.XperiosModuleEnums
 
 Partial Public Class DLAdjustmentViewModel
-    Inherits ContactLedgerViewModel
 
 
 #Region "SharingInfo Properties"

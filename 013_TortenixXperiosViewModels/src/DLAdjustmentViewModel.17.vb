@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.Client
 #End Region
 
 Partial Public Class DLAdjustmentViewModel
-    Inherits Tortenix.Xperios.ViewModels.ContactLedgerViewModel
 
 #Region " ViewModel Load Logic "
 

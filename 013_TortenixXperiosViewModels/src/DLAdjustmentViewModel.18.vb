@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public Class DLAdjustmentViewModel
-    Inherits ContactLedgerViewModel
 
 
 #Region "ServiceType_ServiceTypeDsc"

@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.ViewModels.DLAdjustmentViewModel
 
 Partial Public Class DLAdjustmentViewModel
-    Inherits ContactLedgerViewModel
 
 
 #Region "Properties"

@@ -6,8 +6,7 @@ Imports Tortenix.Xperios.Models
 ''' _Label and a _Visible property, and, for coded values, a _Formatted text. All of them read from
 ''' ServiceType_ServiceTypeLK and change nothing.
 ''' </summary>
-Public Class DLAdjustmentViewModel
-    Inherits ContactLedgerViewModel
+Public Partial Class DLAdjustmentViewModel
 
 #Region "Link Code"
 #Region "Decision Letter Link Code"

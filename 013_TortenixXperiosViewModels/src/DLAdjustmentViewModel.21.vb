@@ -7,8 +7,7 @@ Imports Tortenix.Xperios.Models
 ''' _Formatted property or per-option _Visible properties. The value properties fall back to the
 ''' type's default when no lookup is loaded.
 ''' </summary>
-Public Class DLAdjustmentViewModel
-    Inherits ContactLedgerViewModel
+Public Partial Class DLAdjustmentViewModel
 
     ''' <summary>
     ''' The attribute names the tblServiceType column. That column name matches the lookup member

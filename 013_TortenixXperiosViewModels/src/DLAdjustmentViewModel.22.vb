@@ -7,8 +7,7 @@ Imports Tortenix.Xperios.Core
 ''' optional _Formatted and a _Visible property. User-level overrides are always consulted before
 ''' the built-in defaults.
 ''' </summary>
-Public Class DLAdjustmentViewModel
-    Inherits ContactLedgerViewModel
+Public Partial Class DLAdjustmentViewModel
 
 #Region "Untypeed properties"
 #End Region

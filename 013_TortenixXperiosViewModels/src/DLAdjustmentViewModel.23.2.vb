@@ -4,32 +4,8 @@ Imports Tortenix.Core.ViewModels.TortenixCoreEnums
 Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class DLAdjustmentViewModel
-    Inherits ContactLedgerViewModel
 
 #Region " ** VisibilityCheck: Subsidy_Archive"
-    Public ReadOnly Property Subsidy_Archive_Visible As Boolean
-        Get
-            ' Code-level overrides take precedence. Hidden and Visible decide outright, Default
-            ' falls through to the view-mode rule, and any other result hides the field.
-            Select Case UserCodeCheckVisibility("Subsidy_Archive")
-                Case CheckVisibilityEnum.Hidden
-                    Return False
-                Case CheckVisibilityEnum.Visible
-                    Return True
-                Case CheckVisibilityEnum.Default
-                    ' Both branches return True, so under Default this flag is always shown
-                    ' regardless of ViewMode.
-                    Select Case Me.ViewMode
-                        Case TortenixCoreEnums.ViewModeEnum.Search
-                            Return True
-                        Case Else
-                            Return True
-                    End Select
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 #End Region
 
 #Region " ** ForeignKeyLookup: UserLK(CreatedBy)"
@@ -104,72 +80,7 @@ Partial Public Class DLAdjustmentViewModel
         End Get
     End Property
 
-    ''' <summary>
-    ''' This maps the peek value to the tblUser column for the editor and caps input at 10000
-    ''' characters.
-    ''' </summary>
-    <VSEditor("tblUser", "EmailSignature", MaxLength:=10000)>
-    Public ReadOnly Property CreatedBy_EmailSignature As String
-        Get
-            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
-                Return "(EmailSignature Value)"
-            Else
-                Return CreatedBy_UserLK?.EmailSignature
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property CreatedBy_EmailSignature_Label As String
-        Get
-            Dim label As String = ""
-            ' A per-field override keyed by the prefixed name is tried first. The fallback
-            ' translation is keyed by the bare column name, so the CreatedBy and AuthorisedBy
-            ' labels share one translation entry and its English default.
-            If Not UserGetLabelDsc("CreatedBy_EmailSignature", label) Then label = GetLanguageString("EmailSignature", "Email Signature")
-            Return label
-        End Get
-    End Property
-    Public ReadOnly Property CreatedBy_EmailSignature_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("CreatedBy_EmailSignature")
-                Case CheckVisibilityEnum.Hidden
-                    Return False
-                Case CheckVisibilityEnum.Visible
-                    Return True
-                Case CheckVisibilityEnum.Default
-                    Select Case Me.ViewMode
-                        Case TortenixCoreEnums.ViewModeEnum.Search
-                            ' In VB, comparing a string with "" with = also treats Nothing as
-                            ' empty. So in Search mode the field is hidden both when the user has
-                            ' no signature and when no user lookup was found.
-                            If CreatedBy_EmailSignature = "" Then Return False
-                            Return True
-                        Case Else
-                            Return True
-                    End Select
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
-    <VSEditor("tblUser", "LicenceAllocated")>
-    Public ReadOnly Property CreatedBy_LicenceAllocated As Boolean
-        Get
-            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
-                ' The designer shows the flag as False, so no lookup is needed at design time.
-                Return False
-            Else
-                Return CreatedBy_UserLK?.LicenceAllocated
-            End If
-        End Get
-    End Property
-    Public ReadOnly Property CreatedBy_LicenceAllocated_Label As String
-        Get
-            Dim label As String = ""
-            If Not UserGetLabelDsc("CreatedBy_LicenceAllocated", label) Then label = GetLanguageString("LicenceAllocated", "Licence Allocated")
-            Return label
-        End Get
-    End Property
     Public ReadOnly Property CreatedBy_LicenceAllocated_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("CreatedBy_LicenceAllocated")

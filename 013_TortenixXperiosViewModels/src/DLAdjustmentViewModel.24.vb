@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class DLAdjustmentViewModel
-    Inherits ContactLedgerViewModel
 
     ''' <summary>
     ''' Labels come from the user's label setting when there is one. Otherwise the language

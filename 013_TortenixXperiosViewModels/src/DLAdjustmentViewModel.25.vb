@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class DLAdjustmentViewModel
-    Inherits ContactLedgerViewModel
 
 #Region "Properties"
 #End Region
@@ -291,15 +290,6 @@ Partial Public Class DLAdjustmentViewModel
 
     Friend Shared Sub LoadModesAndLookups(SVM As DLAdjustmentViewModel)
     End Sub
-    Protected Overrides Async Function LoadLookupsAsync() As Task(Of Boolean)
-        ' Base lookups load before this screen's modes and lookups. The method always reports
-        ' success.
-        Await MyBase.LoadLookupsAsync()
-
-        LoadModesAndLookups(Me)
-
-        Return True
-    End Function
 #End Region
 
 #Region "Commands"

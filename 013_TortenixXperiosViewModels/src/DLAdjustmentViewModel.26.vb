@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class DLAdjustmentViewModel
-    Inherits ContactLedgerViewModel
 
     ''' <summary>
     ''' The base class sees every command first; a command it has already processed is returned
@@ -37,12 +36,6 @@ Partial Public Class DLAdjustmentViewModel
         Return Await EnsureItemLoadedAsync()
     End Function
 
-    Public Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
-        If ItemModel Is Nothing Then
-            Return Await GetItemAsync(0)
-        End If
-        Return New ServerReplyContext()
-    End Function
 
     Public Overloads Async Function GetItemAsync(id As Integer, includeDependantsMask As Integer) As Task(Of ServerReplyContext)
         ' Stored before UpdateRequiredAsync so that the check and the load both use the new
@@ -80,9 +73,6 @@ Partial Public Class DLAdjustmentViewModel
         Return reply.ToServerReplyContext()
     End Function
 
-    Public Async Function LoadLinkedTablesAsync() As Task(Of ServerReplyContext)
-        Return Await Task.FromResult(New ServerReplyContext())
-    End Function
 
     Public Async Function AfterGetItemAsync() As Task(Of ServerReplyContext)
         Return Await Task.FromResult(New ServerReplyContext())

@@ -21,7 +21,6 @@ Imports System.Net.Mail
 #End Region
 
 Partial Public Class DLAdjustmentViewModel
-    Inherits ContactLedgerViewModel
 
 #Region "Properties"
 
@@ -111,26 +110,6 @@ Partial Public Class DLAdjustmentViewModel
 
     End Function
 
-    Public Overrides Async Function ExecuteCommandAsync(pCommand As Object) As Task(Of CommandReplyContext)
-
-        Dim lCommandReply = Await MyBase.ExecuteCommandAsync(pCommand)
-
-        ' The base class gets the first chance at every command. Only commands it does not
-        ' process reach Reject and Authorise.
-        If lCommandReply.CommandProcessed Then Return lCommandReply
-
-        Select Case CStr(pCommand)
-            Case "Reject"
-                lCommandReply = Await Me.RejectAuthoriseCreditAsync()
-            Case "Authorise"
-                lCommandReply = Await Me.AuthoriseCreditAsync()
-            Case Else
-                lCommandReply = Await MyBase.ExecuteCommandAsync(pCommand)
-        End Select
-
-        Return lCommandReply
-
-    End Function
 
 #End Region
 
@@ -154,65 +133,8 @@ Partial Public Class DLAdjustmentViewModel
 
     End Function
 
-    Protected Overrides Async Function GetItemAsync(pIncludeDependantsMask As Integer) As Task(Of ServerReplyContext)
 
-        'Retrieve the current item
-        Dim lServerReply = Await Me.GetItemAsync(Me.TransID, pIncludeDependantsMask)
 
-        Return lServerReply
-
-    End Function
-
-    Protected Overrides Async Function GetItemAsync(pTransID As System.Guid, pIncludeDependantsMask As Integer) As Task(Of ServerReplyContext)
-
-        Me.IncludeDependantsMask = pIncludeDependantsMask
-
-        If Not Await Me.UpdateRequiredAsync() Then Return New ServerReplyContext
-
-        ' Lookups are loaded here only when the item has no parent collection.
-        If Me.ParentCollection Is Nothing Then
-            Me.LookupsLoaded = Await Me.LoadLookupsAsync()
-        End If
-
-        Me.BeforeGetItem()
-
-        Dim lServerReply = Await New DLAdjustmentProxy(Me.UseMaster, False).GetDLAdjustmentAsync(pTransID)
-
-        If lServerReply.Success Then
-
-            ' A successful call that returns no model is turned into a not-found failure, and
-            ' ItemModel is left unchanged.
-            If lServerReply.Model Is Nothing Then
-                lServerReply.ResultInformation = ""
-                lServerReply.Success = False
-                lServerReply.ErrorContext = New ErrorContext(String.Format("DLAdjustment with ID {0} not found", pTransID), "", "")
-                Return lServerReply.ToServerReplyContext()
-            End If
-
-            Me.ItemModel = lServerReply.Model
-
-            Await Me.LoadLinkedTablesAsync()
-
-            Await Me.AfterGetItemAsync()
-
-            ' This is cleared last, so values assigned while loading linked tables and in
-            ' AfterGetItemAsync do not leave the item marked as modified.
-            Me.Modified = False
-
-        End If
-
-        Return lServerReply.ToServerReplyContext()
-
-    End Function
-
-    ''' <summary>
-    ''' Adjustments load no linked tables, and the caller ignores the reply.
-    ''' </summary>
-    Protected Overrides Async Function LoadLinkedTablesAsync() As Task(Of ServerReplyContext)
-
-        Return Await Task.FromResult(New ServerReplyContext)
-
-    End Function
 
 #End Region
 

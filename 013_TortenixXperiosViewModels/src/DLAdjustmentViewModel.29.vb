@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class DLAdjustmentViewModel
-    Inherits ContactLedgerViewModel
 
 #Region "Methods"
 

@@ -4,7 +4,6 @@ Imports Tortenix.Core.ViewModels
 Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Shared.ViewModels
 Partial Public Class DLAdjustmentViewModel
-  Inherits ContactLedgerViewModel
 
 #Region "Fields"
 
@@ -380,122 +379,9 @@ Partial Public Class DLAdjustmentViewModel
       End Select
     End Get
   End Property
-  Public ReadOnly Property SourceType_HireCharge_Visible() As Boolean
-    Get
-      Select Case UserCodeCheckVisibility("SourceType_HireCharge")
-        Case TortenixCoreEnums.CheckVisibilityEnum.InvisibleByUserCode
-          Return False
-        Case TortenixCoreEnums.CheckVisibilityEnum.VisibleByUserCode
-          Return True
-        Case TortenixCoreEnums.CheckVisibilityEnum.DefaultMode
-          Return True
-        Case Else
-          Return False
-      End Select
-    End Get
-  End Property
-  Public ReadOnly Property SourceType_SchoolContract_Visible() As Boolean
-    Get
-      Select Case UserCodeCheckVisibility("SourceType_SchoolContract")
-        Case TortenixCoreEnums.CheckVisibilityEnum.InvisibleByUserCode
-          Return False
-        Case TortenixCoreEnums.CheckVisibilityEnum.VisibleByUserCode
-          Return True
-        Case TortenixCoreEnums.CheckVisibilityEnum.DefaultMode
-          Return True
-        Case Else
-          Return False
-      End Select
-    End Get
-  End Property
-  Public ReadOnly Property SourceType_TuitionSubsidy_Visible() As Boolean
-    Get
-      Select Case UserCodeCheckVisibility("SourceType_TuitionSubsidy")
-        Case TortenixCoreEnums.CheckVisibilityEnum.InvisibleByUserCode
-          Return False
-        Case TortenixCoreEnums.CheckVisibilityEnum.VisibleByUserCode
-          Return True
-        Case TortenixCoreEnums.CheckVisibilityEnum.DefaultMode
-          Return True
-        Case Else
-          Return False
-      End Select
-    End Get
-  End Property
-  Public ReadOnly Property SourceType_HireSubsidy_Visible() As Boolean
-    Get
-      Select Case UserCodeCheckVisibility("SourceType_HireSubsidy")
-        Case TortenixCoreEnums.CheckVisibilityEnum.InvisibleByUserCode
-          Return False
-        Case TortenixCoreEnums.CheckVisibilityEnum.VisibleByUserCode
-          Return True
-        Case TortenixCoreEnums.CheckVisibilityEnum.DefaultMode
-          Return True
-        Case Else
-          Return False
-      End Select
-    End Get
-  End Property
-  Public ReadOnly Property SourceType_SLA_Visible() As Boolean
-    Get
-      Select Case UserCodeCheckVisibility("SourceType_SLA")
-        Case TortenixCoreEnums.CheckVisibilityEnum.InvisibleByUserCode
-          Return False
-        Case TortenixCoreEnums.CheckVisibilityEnum.VisibleByUserCode
-          Return True
-        Case TortenixCoreEnums.CheckVisibilityEnum.DefaultMode
-          Return True
-        Case Else
-          Return False
-      End Select
-    End Get
-  End Property
 
 
-  Public ReadOnly Property SourceType_ToolTip As String
-    Get
-      Dim _str As String = UserDefinedToolTip("SourceType")
-      If _str = "" Then
-        ' Without a user tooltip, the language string is used, and it falls back to an empty
-        ' tooltip.
-        _str = XperiosLanguage.GetLanguageString("SourceType_ToolTip", "")
-      End If
-      Return _str
-    End Get
-  End Property
 
-  ''' <summary>
-  ''' This overrides the base ledger Status so that it reads from and writes to the adjustment
-  ''' model.
-  ''' </summary>
-  Public Overrides Property Status As String
-    Get
-      ' In design mode the code "A" is returned, which formats as "Authorised".
-      If Bootstrapper.IsDesignMode Then Return "A"
-      If ItemModel Is Nothing Then
-        If Me.LKDLAdjustmentViewModel IsNot Nothing Then
-          Return LKDLAdjustmentViewModel.GetValue(Of String)("Status")
-        End If
-        Return Nothing
-      End If
-      Return ItemModel.Status
-    End Get
-    Set(value As String)
-      ' A Nothing value is ignored, so Status cannot be cleared through this setter.
-      If value Is Nothing Then Return
-      If ItemModel Is Nothing Then Return
-      Dim _old = ItemModel.Status
-      If ChangePropertyValue(Of String)(ItemModel.Status, value, "Status") Then
-        RaisePropertyChanged("Status")
-        ' Status_Formatted is derived from Status and must be refreshed with it.
-        RaisePropertyChanged("Status_Formatted")
-      End If
-      ItemModel.MarkAsModified()
-      If Me.Attached Then Me.ParentCollection.Modified = True
-      Me.Modified = True
-      PropertyModified("Status", _old, True)
-    End Set
-  End Property
 
   ''' <summary>
   ''' Overrides the base readable form with the adjustment's own status codes.
@@ -522,15 +408,6 @@ Partial Public Class DLAdjustmentViewModel
     End Get
   End Property
 
-  Public Overrides ReadOnly Property Status_Label() As String
-    Get
-      Dim strLabelText As String = ""
-      If UserGetLabelDsc("Status", strLabelText) = False Then
-        strLabelText = XperiosLanguage.GetLanguageString("Status", "Status")
-      End If
-      Return strLabelText
-    End Get
-  End Property
   Public Overrides ReadOnly Property Status_Visible As Boolean
     Get
       Select Case UserCodeCheckVisibility("Status")

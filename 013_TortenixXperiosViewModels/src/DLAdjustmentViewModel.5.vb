@@ -2,7 +2,7 @@ Imports Tortenix
 Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
-Partial Public Class DLAdjustmentViewModel : Inherits ContactLedgerViewModel
+Partial Public Class DLAdjustmentViewModel
 
 #Region "specific"
     ''' <summary>

@@ -9,7 +9,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.DataProxy.DLAdjustmentProxy
 
 Partial Public Class DLAdjustmentViewModel
-    Inherits ContactLedgerViewModel
 #Region "Properties"
 
 #Region "Ledger Properties"
@@ -247,23 +246,6 @@ Partial Public Class DLAdjustmentViewModel
 
 #End Region
 #Region "Public Functions"
-    ''' <summary>
-    ''' To be called by anything wanting to guarantee that the item is loaded
-    ''' </summary>
-    Public Shadows Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
-        Dim result As ServerReplyContext = Nothing
-
-        ' Unlike GetItemAsync, a loaded item is reported as success without re-initialising the
-        ' view model. Because this method Shadows rather than overrides, a call made through a
-        ' base-class reference runs the base version instead.
-        If Me.ItemModel IsNot Nothing Then
-            result = ServerReplyContext.CreateServerSuccessResponse()
-            Return result
-        End If
-
-        result = Await GetItemAsync()
-        Return result
-    End Function
 
     ''' <summary>
     ''' Gets the item, re-initialising the view model if the item is already loaded.

@@ -4,7 +4,6 @@ Imports System.Threading
 
 
 Partial Public Class DLAdjustmentViewModel
-    Inherits ContactLedgerViewModel
 
 
     ''' <summary>

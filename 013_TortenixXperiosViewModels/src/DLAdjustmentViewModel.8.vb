@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public Class DLAdjustmentViewModel
-    Inherits ContactLedgerViewModel
 
     ''' <summary>
     ''' Every field in this class follows the same pattern. A value is read through a linked lookup,

@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class DLAdjustmentViewModel
-    Inherits ContactLedgerViewModel
 
     ''' <summary>
     ''' Read-only fields of the linked activity rate and bursaries for the adjustment screen. Most

@@ -3,7 +3,6 @@ Imports Tortenix.Core
 Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class DLAdjustmentViewModel
-    Inherits ContactLedgerViewModel
 
 
     Public Property Bursary1_BursaryLK As LKBursaryViewModel
@@ -73,48 +72,9 @@ Partial Public Class DLAdjustmentViewModel
         '!! NOTE ! We cannot set here, as it is a ReadOnly property (from a lookup)
     End Property
 
-    <VSEditor("tblBursary", "BursaryDsc", MaxLength:=50)>
-    Public ReadOnly Property Bursary1_BursaryDsc As String
-        Get
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then
-                Return "(BursaryDsc Value)"
-            Else
-                Return Me.Bursary1_BursaryLK?.BursaryDsc
-            End If
-        End Get
-        '!! NOTE ! We cannot set here, as it is a ReadOnly property (from a lookup)
-    End Property
-
-    Public ReadOnly Property Bursary1_BursaryDsc_Label As String
-        Get
-            Dim _result As String = ""
-            If Not UserGetLabelDsc(NameOf(Bursary1_BursaryDsc), _result) Then
-                Return XperiosLanguage.GetLanguageString("BursaryDsc", "Bursary")
-            End If
-            Return _result
-        End Get
-    End Property
 
 
-    Public ReadOnly Property Bursary1_BursaryDsc_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility(NameOf(Bursary1_BursaryDsc))
-                Case TortenixCoreEnums.CheckVisibilityEnum.DoNotShow
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.UseCoreSettings
-                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Normal Then
-                        If Bursary1_BursaryDsc = "" AndAlso 1 = 1 Then
-                            Return False
-                        End If
-                    End If
-                    Return True
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
+
 
     <VSEditor("tblBursary", "Archive")>
     Public ReadOnly Property Bursary1_Archive As Boolean
@@ -128,36 +88,8 @@ Partial Public Class DLAdjustmentViewModel
         '!! NOTE ! We cannot set here, as it is a ReadOnly property (from a lookup)
     End Property
 
-    Public ReadOnly Property Bursary1_Archive_Label As String
-        Get
-            Dim _result As String = ""
-            If Not UserGetLabelDsc(NameOf(Bursary1_Archive), _result) Then
-                Return XperiosLanguage.GetLanguageString("Archive", "Archive")
-            End If
-            Return _result
-        End Get
-    End Property
 
 
-    Public ReadOnly Property Bursary1_Archive_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility(NameOf(Bursary1_Archive))
-                Case TortenixCoreEnums.CheckVisibilityEnum.DoNotShow
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.UseCoreSettings
-                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Normal Then
-                        If 1 = 0 Then
-                            Return False
-                        End If
-                    End If
-                    Return True
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
     Public Property Bursary2_BursaryLK As LKBursaryViewModel
         Get
@@ -226,27 +158,7 @@ Partial Public Class DLAdjustmentViewModel
         '!! NOTE ! We cannot set here, as it is a ReadOnly property (from a lookup)
     End Property
 
-    <VSEditor("tblBursary", "BursaryDsc", MaxLength:=50)>
-    Public ReadOnly Property Bursary2_BursaryDsc As String
-        Get
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then
-                Return "(BursaryDsc Value)"
-            Else
-                Return Me.Bursary2_BursaryLK?.BursaryDsc
-            End If
-        End Get
-        '!! NOTE ! We cannot set here, as it is a ReadOnly property (from a lookup)
-    End Property
 
-    Public ReadOnly Property Bursary2_BursaryDsc_Label As String
-        Get
-            Dim _result As String = ""
-            If Not UserGetLabelDsc(NameOf(Bursary2_BursaryDsc), _result) Then
-                Return XperiosLanguage.GetLanguageString("BursaryDsc", "Bursary")
-            End If
-            Return _result
-        End Get
-    End Property
 
 
     Public ReadOnly Property Bursary2_BursaryDsc_Visible As Boolean
@@ -465,9 +377,6 @@ Partial Public Class DLAdjustmentViewModel
         End Get
     End Property
 
-    Public Async Function EnsureDebtor_DebtorLKLoadedAsync() As Task
-        Await DebtorLoader.WaitUntilLoaded(m_Debtor_DebtorLK)
-    End Function
 
     Public Property Debtor_DebtorLK As LKDebtorViewModel
         Get

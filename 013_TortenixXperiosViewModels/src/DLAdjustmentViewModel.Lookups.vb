@@ -6,18 +6,7 @@ Imports DP = Tortenix.Xperios.DataProxy
 Imports BM = Tortenix.Xperios.Models
 Imports DBC = Tortenix.Xperios.DataProxy.XperiosDatabaseConstants(Of Microsoft.Data.Sqlite.SqliteConnection, Microsoft.Data.Sqlite.SqliteTransaction)
 
-Partial Public Class DLAdjustmentViewModel : Inherits ContactLedgerViewModel
-	''' <summary>
-	''' The model is attached before LKViewModel is assigned, so anything reading LKViewModel never
-	''' sees it without a model.
-	''' </summary>
-	Protected Overrides Sub InitLookupViewModel()
-		Dim LSVM As New LKDLAdjustmentViewModel
-
-		LSVM.LKDLAdjustmentModel = New BM.LKDLAdjustmentModel
-
-		LKViewModel = LSVM
-	End Sub
+Partial Public Class DLAdjustmentViewModel
 
 
 #Region "AcademicYear_AcademicYearLK"
@@ -90,219 +79,18 @@ Partial Public Class DLAdjustmentViewModel : Inherits ContactLedgerViewModel
 #End Region
 
 #Region "AcademicYear_AcademicYearDsc"
-	<VSEditor("tblAcademicYear", "AcademicYearDsc", MaxLength:=50)> Public ReadOnly Property AcademicYear_AcademicYearDsc As String
-		Get
-			If Bootstrapper.IsDesignMode Then
-				Return "(AcademicYearDsc Value)"
-			Else
-				Return AcademicYear_AcademicYearLK?.AcademicYearDsc
-			End If
-		End Get
-	End Property
-	Public ReadOnly Property AcademicYear_AcademicYearDsc_Label As String
-		Get
-			Dim Lbl As String = ""
-
-			If UserGetLabelDsc("AcademicYear_AcademicYearDsc", Lbl) = False Then Lbl = XperiosLanguage.GetLanguageString("AcademicYearDsc", "Academic Year")
-
-			Return Lbl
-		End Get
-	End Property
-	Public ReadOnly Property AcademicYear_AcademicYearDsc_Visible As Boolean
-		Get
-			Select Case UserCodeCheckVisibility("AcademicYear_AcademicYearDsc")
-				Case TortenixCoreEnums.CheckVisibilityEnum.IsNotVisible : Return False
-				Case TortenixCoreEnums.CheckVisibilityEnum.IsVisible : Return True
-				Case TortenixCoreEnums.CheckVisibilityEnum.UseDefault
-					If ViewMode = TortenixCoreEnums.ViewModeEnum.ViewOnly Then
-						' In Visual Basic, Nothing compares equal to "", so a year with no lookup
-						' match is hidden in view-only mode.
-						If AcademicYear_AcademicYearDsc = "" Then
-							Return False
-						Else
-							Return True
-						End If
-					Else
-						Return True
-					End If
-				Case Else
-					Return False
-			End Select
-		End Get
-	End Property
 #End Region
 
 #Region "AcademicYear_AcademicYearNo"
-	<VSEditor("tblAcademicYear", "AcademicYearNo")> Public ReadOnly Property AcademicYear_AcademicYearNo As Integer
-		Get
-			If Bootstrapper.IsDesignMode Then
-				Return 1
-			Else
-				Return AcademicYear_AcademicYearLK?.AcademicYearNo
-			End If
-		End Get
-	End Property
-	Public ReadOnly Property AcademicYear_AcademicYearNo_Label As String
-		Get
-			Dim Lbl As String = ""
-
-			If UserGetLabelDsc("AcademicYear_AcademicYearNo", Lbl) = False Then Lbl = XperiosLanguage.GetLanguageString("AcademicYearNo", "Academic Year No")
-
-			Return Lbl
-		End Get
-	End Property
-	Public ReadOnly Property AcademicYear_AcademicYearNo_Visible As Boolean
-		Get
-			Select Case UserCodeCheckVisibility("AcademicYear_AcademicYearNo")
-				Case TortenixCoreEnums.CheckVisibilityEnum.IsNotVisible : Return False
-				Case TortenixCoreEnums.CheckVisibilityEnum.IsVisible : Return True
-				Case TortenixCoreEnums.CheckVisibilityEnum.UseDefault
-					If ViewMode = TortenixCoreEnums.ViewModeEnum.ViewOnly Then
-						If AcademicYear_AcademicYearNo = 0 Then
-							Return False
-						Else
-							Return True
-						End If
-					Else
-						Return True
-					End If
-				Case Else
-					Return False
-			End Select
-		End Get
-	End Property
 #End Region
 
 #Region "AcademicYear_DefaultFirstSession"
-	<VSEditor("tblAcademicYear", "DefaultFirstSession")> Public ReadOnly Property AcademicYear_DefaultFirstSession As Date
-		Get
-			If Bootstrapper.IsDesignMode Then
-				Return CDate("01-Jan-2000")
-			Else
-				Return AcademicYear_AcademicYearLK?.DefaultFirstSession
-			End If
-		End Get
-	End Property
-	Public ReadOnly Property AcademicYear_DefaultFirstSession_Formatted As String
-		Get
-			Dim Tmp As String = ""
-
-			' The month name follows the UI culture. For example, 1 September 2023 shows as
-			' "01-Sep-23" in English cultures.
-			If UserGetFormattedValue("AcademicYear_DefaultFirstSession", Tmp) = False Then Tmp = String.Format(Threading.Thread.CurrentThread.CurrentUICulture, "{0:dd-MMM-yy}", AcademicYear_DefaultFirstSession)
-
-			Return Tmp
-		End Get
-	End Property
-	Public ReadOnly Property AcademicYear_DefaultFirstSession_Label As String
-		Get
-			Dim Lbl As String = ""
-
-			If UserGetLabelDsc("AcademicYear_DefaultFirstSession", Lbl) = False Then Lbl = XperiosLanguage.GetLanguageString("DefaultFirstSession", "Default First Session")
-
-			Return Lbl
-		End Get
-	End Property
-	Public ReadOnly Property AcademicYear_DefaultFirstSession_Visible As Boolean
-		Get
-			Select Case UserCodeCheckVisibility("AcademicYear_DefaultFirstSession")
-				Case TortenixCoreEnums.CheckVisibilityEnum.IsNotVisible : Return False
-				Case TortenixCoreEnums.CheckVisibilityEnum.IsVisible : Return True
-				Case TortenixCoreEnums.CheckVisibilityEnum.UseDefault
-					If ViewMode = TortenixCoreEnums.ViewModeEnum.ViewOnly Then
-						' Nothing for a Date is its default value, 01-Jan-0001. A year with that
-						' date is hidden in view-only mode.
-						If AcademicYear_DefaultFirstSession = Nothing Then
-							Return False
-						Else
-							Return True
-						End If
-					Else
-						Return True
-					End If
-				Case Else
-					Return False
-			End Select
-		End Get
-	End Property
 #End Region
 
 #Region "AcademicYear_DefaultSessions"
-	<VSEditor("tblAcademicYear", "DefaultSessions")> Public ReadOnly Property AcademicYear_DefaultSessions As Byte
-		Get
-			If Bootstrapper.IsDesignMode Then
-				Return 1
-			Else
-				Return AcademicYear_AcademicYearLK?.DefaultSessions
-			End If
-		End Get
-	End Property
-	Public ReadOnly Property AcademicYear_DefaultSessions_Label As String
-		Get
-			Dim Lbl As String = ""
-
-			If UserGetLabelDsc("AcademicYear_DefaultSessions", Lbl) = False Then Lbl = XperiosLanguage.GetLanguageString("DefaultSessions", "Default Sessions")
-
-			Return Lbl
-		End Get
-	End Property
-	Public ReadOnly Property AcademicYear_DefaultSessions_Visible As Boolean
-		Get
-			Select Case UserCodeCheckVisibility("AcademicYear_DefaultSessions")
-				Case TortenixCoreEnums.CheckVisibilityEnum.IsNotVisible : Return False
-				Case TortenixCoreEnums.CheckVisibilityEnum.IsVisible : Return True
-				Case TortenixCoreEnums.CheckVisibilityEnum.UseDefault
-					If ViewMode = TortenixCoreEnums.ViewModeEnum.ViewOnly Then
-						' Under UseDefault this is always visible, in both view-only and edit
-						' modes.
-						Return True
-					Else
-						Return True
-					End If
-				Case Else
-					Return False
-			End Select
-		End Get
-	End Property
 #End Region
 
 #Region "AcademicYear_OpenSchedule"
-	<VSEditor("tblAcademicYear", "OpenSchedule")> Public ReadOnly Property AcademicYear_OpenSchedule As Boolean
-		Get
-			If Bootstrapper.IsDesignMode Then
-				Return False
-			Else
-				Return AcademicYear_AcademicYearLK?.OpenSchedule
-			End If
-		End Get
-	End Property
-	Public ReadOnly Property AcademicYear_OpenSchedule_Label As String
-		Get
-			Dim Lbl As String = ""
-
-			If UserGetLabelDsc("AcademicYear_OpenSchedule", Lbl) = False Then Lbl = XperiosLanguage.GetLanguageString("OpenSchedule", "Open Schedule")
-
-			Return Lbl
-		End Get
-	End Property
-	Public ReadOnly Property AcademicYear_OpenSchedule_Visible As Boolean
-		Get
-			Select Case UserCodeCheckVisibility("AcademicYear_OpenSchedule")
-				Case TortenixCoreEnums.CheckVisibilityEnum.IsNotVisible : Return False
-				Case TortenixCoreEnums.CheckVisibilityEnum.IsVisible : Return True
-				Case TortenixCoreEnums.CheckVisibilityEnum.UseDefault
-					If ViewMode = TortenixCoreEnums.ViewModeEnum.ViewOnly Then
-						' Under UseDefault this is always visible, in both view-only and edit
-						' modes.
-						Return True
-					Else
-						Return True
-					End If
-				Case Else
-					Return False
-			End Select
-		End Get
-	End Property
 #End Region
 
 #Region "AcademicYear_OpenPupilProgression"
@@ -350,31 +138,6 @@ Partial Public Class DLAdjustmentViewModel : Inherits ContactLedgerViewModel
 			Else
 				Return AcademicYear_AcademicYearLK?.Archive
 			End If
-		End Get
-	End Property
-	Public ReadOnly Property AcademicYear_Archive_Label As String
-		Get
-			Dim Lbl As String = ""
-
-			If UserGetLabelDsc("AcademicYear_Archive", Lbl) = False Then Lbl = XperiosLanguage.GetLanguageString("Archive", "Archive")
-
-			Return Lbl
-		End Get
-	End Property
-	Public ReadOnly Property AcademicYear_Archive_Visible As Boolean
-		Get
-			Select Case UserCodeCheckVisibility("AcademicYear_Archive")
-				Case TortenixCoreEnums.CheckVisibilityEnum.IsNotVisible : Return False
-				Case TortenixCoreEnums.CheckVisibilityEnum.IsVisible : Return True
-				Case TortenixCoreEnums.CheckVisibilityEnum.UseDefault
-					If ViewMode = TortenixCoreEnums.ViewModeEnum.ViewOnly Then
-						Return True
-					Else
-						Return True
-					End If
-				Case Else
-					Return False
-			End Select
 		End Get
 	End Property
 #End Region

@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Models
 
 
 Partial Public Class DLAdjustmentViewModelCollection
-    Inherits ContactLedgerViewModelCollection
     ''' <summary>
     ''' Each of these four loaders runs the same steps and differs only in the proxy query. With
     ''' ClearList left False, the results are added to the items already held.

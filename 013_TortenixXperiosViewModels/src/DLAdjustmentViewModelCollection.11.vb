@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Core.DataEnums
 Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 Partial Public Class DLAdjustmentViewModelCollection
-    Inherits ContactLedgerViewModelCollection
     Public Async Function GetItemsByDiscountCodeIDAsync(ByVal DiscountCodeID As Guid, Optional ClearList As Boolean = False) As Task(Of ServerModelListReplyContext(Of DLAdjustmentModel))
         Dim DLAdjustmentListReplyContext As ServerModelListReplyContext(Of DLAdjustmentModel) = Await New DLAdjustmentProxy(UseMaster, False).GetDLAdjustmentModelListByDiscountCodeIDAsync(DiscountCodeID)
         Await LoadListAsync(DLAdjustmentListReplyContext, ClearList)

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class DLAdjustmentViewModelCollection
-    Inherits ContactLedgerViewModelCollection(Of DLAdjustmentViewModel, DLAdjustmentModel, Guid, Guid)
 
 #Region " ~~~ Methods ~~~ "
 

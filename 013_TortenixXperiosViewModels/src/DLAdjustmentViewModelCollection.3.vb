@@ -1,5 +1,4 @@
 Partial Public Class DLAdjustmentViewModelCollection
-    Inherits ContactLedgerViewModelCollection
 
     Async Function GetItemsByAuthorisedByAsync( _
                         AuthorisedBy As System.Guid, _

@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Core.Recordset
 Imports Tortenix.Xperios.Core.DataEnums
 
 Partial Public Class DLAdjustmentViewModelCollection
-    Inherits ContactLedgerViewModelCollection
 
     ''' <summary>
     ''' Loads one record and makes it the current item. On failure the reply carries the server

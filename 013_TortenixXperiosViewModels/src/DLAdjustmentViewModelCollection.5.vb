@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class DLAdjustmentViewModelCollection
-    Inherits ContactLedgerViewModelCollection
 
     Public Async Function GetLookupByActivityRateAsync(ActivityRate As Guid,
                                                        Optional ClearList As Boolean = True) As Task(Of ServerReplyContext)

@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Models
 #End Region
 
 Partial Public Class DLAdjustmentViewModelCollection
-   Inherits ContactLedgerViewModelCollection
 
    ''' <summary>
    ''' The Remission, ServiceType and Subsidy lookups below follow the same steps, with a different

@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class DLAdjustmentViewModelCollection
-    Inherits ContactLedgerViewModelCollection
 
     ''' <summary>
     ''' Returns the proxy's failure reply, or a new ServerReplyContext once every row is loaded.

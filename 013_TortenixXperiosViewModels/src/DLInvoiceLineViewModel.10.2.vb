@@ -3,7 +3,6 @@ Imports Tortenix.Core.ViewModels
 Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class DLInvoiceLineViewModel
-    Inherits ContactLedgerViewModel
 
 #Region "INTELLISENSE_START"
 #Region "Tortenix.Xperios.Shared.ViewModels.DLInvoiceLineViewModel, Tortenix.Xperios.CoreServer"

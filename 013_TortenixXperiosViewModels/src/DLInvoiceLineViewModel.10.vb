@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class DLInvoiceLineViewModel
-    Inherits ContactLedgerViewModel
 
 #Region "SubsidyTransLineID PupilID Visibility"
 
@@ -324,17 +323,6 @@ Partial Public Class DLInvoiceLineViewModel
 
 #Region "PupilID PupilLK"
 
-    ''' <summary>
-    ''' Loads the pupil lookup that every PupilID_* property below reads. Until it completes, those
-    ''' properties return Nothing, 0 or False, which View mode treats as empty. With no PupilID it
-    ''' makes no call and leaves the lookup untouched.
-    ''' </summary>
-    Public Async Function EnsurePupilID_PupilLKLoadedAsync() As Task
-        ' This guard keeps a null key from reaching the shared lookup loader.
-        If Me.PupilID IsNot Nothing Then
-            Await EnsureLookupLoadedAsync(Of LKPupilViewModel, tblPupil)(LKTable:=PupilID_PupilLK, PrimaryKey:=Me.PupilID)
-        End If
-    End Function
 
 #End Region
 

@@ -3,7 +3,6 @@ Imports Tortenix.Core
 Imports Tortenix.Core.ViewModels
 Imports Tortenix.Xperios.Shared.ViewModels
 Partial Public Class DLInvoiceLineViewModel
-    Inherits ContactLedgerViewModel
 #Region "SubsidyTransLineID_SourceID"
     Public ReadOnly Property SubsidyTransLineID_SourceID_Visible() As Boolean
         Get
@@ -106,29 +105,6 @@ Partial Public Class DLInvoiceLineViewModel
         End Get
     End Property
 
-    Public ReadOnly Property SubsidyTransLineID_PupilID_Visible() As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("SubsidyTransLineID_PupilID")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Invisible
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Default
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Edit Then
-                        If Me.SubsidyTransLineID_PupilID Is Nothing Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        'if it is not edit mode then we must be in datagrid so always show
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 #End Region
 #Region "SubsidyTransLineID_PaidValue"
     <VSEditor("tblDLInvoiceLine", "PaidValue")>
@@ -191,51 +167,7 @@ Partial Public Class DLInvoiceLineViewModel
     End Property
 #End Region
 #Region "SubsidyTransLineID_Reference"
-    <VSEditor("tblDLInvoiceLine", "Reference", MaxLength:=100)>
-    Public ReadOnly Property SubsidyTransLineID_Reference As String
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return "(Reference Value)"
-            Else
-                Return Me.SubsidyTransLineID_DLInvoiceLineLK?.Reference
-            End If
-        End Get
-    End Property
-    Public ReadOnly Property SubsidyTransLineID_Reference_Label As String
-        Get
-            Dim strResult As String = ""
-            If Me.UserGetLabelDsc("SubsidyTransLineID_Reference", strResult) = False Then
-                strResult = XperiosLanguage.GetLanguageString("Reference", "Reference")
-            End If
-            Return strResult
-        End Get
-    End Property
 
-    Public ReadOnly Property SubsidyTransLineID_Reference_Visible() As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("SubsidyTransLineID_Reference")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Invisible
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Default
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Edit Then
-                        ' VB's = treats Nothing as equal to "". A missing lookup therefore hides
-                        ' the field in edit mode, just as an empty string does.
-                        If Me.SubsidyTransLineID_Reference = "" Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        'if it is not edit mode then we must be in datagrid so always show
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 #End Region
 #Region "LedgerCode_LedgerCodeLK"
     Private m_LedgerCode_LedgerCodeLK As LKLedgerCodeViewModel
@@ -310,193 +242,14 @@ Partial Public Class DLInvoiceLineViewModel
     End Property
 #End Region
 #Region "LedgerCode_LedgerCodeDsc"
-    <VSEditor("tblLedgerCode", "LedgerCodeDsc", MaxLength:=50)>
-    Public ReadOnly Property LedgerCode_LedgerCodeDsc As String
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return "(LedgerCodeDsc Value)"
-            Else
-                Return Me.LedgerCode_LedgerCodeLK?.LedgerCodeDsc
-            End If
-        End Get
-    End Property
-    Public ReadOnly Property LedgerCode_LedgerCodeDsc_Label As String
-        Get
-            Dim strResult As String = ""
-            If Me.UserGetLabelDsc("LedgerCode_LedgerCodeDsc", strResult) = False Then
-                strResult = XperiosLanguage.GetLanguageString("LedgerCodeDsc", "Ledger Code")
-            End If
-            Return strResult
-        End Get
-    End Property
 
-    Public ReadOnly Property LedgerCode_LedgerCodeDsc_Visible() As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("LedgerCode_LedgerCodeDsc")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Invisible
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Default
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Edit Then
-                        ' Nothing from a missing ledger code lookup compares equal to "" here and
-                        ' hides the field in edit mode.
-                        If Me.LedgerCode_LedgerCodeDsc = "" Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        'if it is not edit mode then we must be in datagrid so always show
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 #End Region
 #Region "LedgerCode_LedgerCodeRef"
-    <VSEditor("tblLedgerCode", "LedgerCodeRef", MaxLength:=50)>
-    Public ReadOnly Property LedgerCode_LedgerCodeRef As String
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return "(LedgerCodeRef Value)"
-            Else
-                Return Me.LedgerCode_LedgerCodeLK?.LedgerCodeRef
-            End If
-        End Get
-    End Property
-    Public ReadOnly Property LedgerCode_LedgerCodeRef_Label As String
-        Get
-            Dim strResult As String = ""
-            If Me.UserGetLabelDsc("LedgerCode_LedgerCodeRef", strResult) = False Then
-                strResult = XperiosLanguage.GetLanguageString("LedgerCodeRef", "Ledger Code Ref")
-            End If
-            Return strResult
-        End Get
-    End Property
 
-    Public ReadOnly Property LedgerCode_LedgerCodeRef_Visible() As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("LedgerCode_LedgerCodeRef")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Invisible
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Default
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Edit Then
-                        If Me.LedgerCode_LedgerCodeRef = "" Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        'if it is not edit mode then we must be in datagrid so always show
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 #End Region
 #Region "LedgerCode_LedgerCodeType"
-    <VSEditor("tblLedgerCode", "LedgerCodeType")>
-    Public ReadOnly Property LedgerCode_LedgerCodeType As Integer
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return 10
-            Else
-                Return Me.LedgerCode_LedgerCodeLK?.LedgerCodeType
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property LedgerCode_LedgerCodeType_Formatted() As String
-        Get
-            Dim strResult As String = ""
-            If Me.UserGetFormattedValue("LedgerCode_LedgerCodeType", strResult) = False Then
-                'default formatting
-                Select Case LedgerCode_LedgerCodeType
-                    Case LedgerCodeTypeEnum.Asset
-                        Return "Asset"
-                    Case LedgerCodeTypeEnum.Income
-                        Return "Income"
-                    Case Else
-                        Return ""
-                End Select
-            End If
-            Return strResult
-        End Get
-    End Property
-    Public ReadOnly Property LedgerCode_LedgerCodeType_Label As String
-        Get
-            Dim strResult As String = ""
-            If Me.UserGetLabelDsc("LedgerCode_LedgerCodeType", strResult) = False Then
-                strResult = XperiosLanguage.GetLanguageString("LedgerCodeType", "Ledger Code Type")
-            End If
-            Return strResult
-        End Get
-    End Property
 
-    Public ReadOnly Property LedgerCode_LedgerCodeType_Visible() As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("LedgerCode_LedgerCodeType")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Invisible
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Default
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Edit Then
-                        ' A type of 0 counts as empty. Any non-zero type shows, even one that the
-                        ' formatter below renders as "".
-                        If Me.LedgerCode_LedgerCodeType = 0 Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        'if it is not edit mode then we must be in datagrid so always show
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
-    Public ReadOnly Property LedgerCode_LedgerCodeType_Asset_Visible() As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("LedgerCode_LedgerCodeType_Asset")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Invisible
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Default
-                    ' Under Default this option always shows, whatever the mode or the current
-                    ' type.
-                    Return True
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
-    Public ReadOnly Property LedgerCode_LedgerCodeType_Income_Visible() As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("LedgerCode_LedgerCodeType_Income")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Invisible
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Default
-                    ' Under Default this option always shows, whatever the mode or the current
-                    ' type.
-                    Return True
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 #End Region
 #Region "LedgerCode_Archive"
     <VSEditor("tblLedgerCode", "Archive")>
@@ -509,62 +262,9 @@ Partial Public Class DLInvoiceLineViewModel
             End If
         End Get
     End Property
-    Public ReadOnly Property LedgerCode_Archive_Label As String
-        Get
-            Dim strResult As String = ""
-            If Me.UserGetLabelDsc("LedgerCode_Archive", strResult) = False Then
-                strResult = XperiosLanguage.GetLanguageString("Archive", "Archive")
-            End If
-            Return strResult
-        End Get
-    End Property
 
-    Public ReadOnly Property LedgerCode_Archive_Visible() As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("LedgerCode_Archive")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Invisible
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Default
-                    ' Both branches return True, so under Default the archive flag always shows,
-                    ' even in edit mode, whatever its value.
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Edit Then
-                        Return True
-                    Else
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 #End Region
 #Region "PupilID_PupilLK"
-    ''' <summary>
-    ''' Loads the pupil lookup only when PupilID is set and the cache is empty or holds another
-    ''' pupil. Otherwise it completes without doing any work. ParentCollection and
-    ''' ParentUpdateableViewModel must be non-null whenever a load is needed.
-    ''' </summary>
-    Public Async Function EnsurePupilID_PupilLKLoadedAsync() As Task
-        If PupilID IsNot Nothing Then
-            If Me.m_PupilID_PupilLK IsNot Nothing Then
-                If Me.m_PupilID_PupilLK.ID <> Me.PupilID Then
-                    ' The loader is asked for the lookup by the string key "PupilID_PupilLK", so
-                    ' renaming the property does not rename the request.
-                    Await Task.Run(Async Function()
-                                       Await Me.ParentCollection.ParentUpdateableViewModel.EnsureLKLoadedAsync("PupilID_PupilLK", Me.PupilID)
-                                       Return Nothing
-                                   End Function)
-                End If
-            Else
-                Await Task.Run(Async Function()
-                                   Await Me.ParentCollection.ParentUpdateableViewModel.EnsureLKLoadedAsync("PupilID_PupilLK", Me.PupilID)
-                                   Return Nothing
-                               End Function)
-            End If
-        End If
-    End Function
 
     Private m_PupilID_PupilLK As LKPupilViewModel
     ''' <summary>
@@ -619,221 +319,19 @@ Partial Public Class DLInvoiceLineViewModel
     End Property
 #End Region
 #Region "PupilID_PupilNo"
-    <VSEditor("tblPupil", "PupilNo")>
-    Public ReadOnly Property PupilID_PupilNo As Integer
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return 1
-            Else
-                Return Me.PupilID_PupilLK?.PupilNo
-            End If
-        End Get
-    End Property
-    Public ReadOnly Property PupilID_PupilNo_Label As String
-        Get
-            Dim strResult As String = ""
-            If Me.UserGetLabelDsc("PupilID_PupilNo", strResult) = False Then
-                strResult = XperiosLanguage.GetLanguageString("PupilNo", "Pupil No")
-            End If
-            Return strResult
-        End Get
-    End Property
 
-    Public ReadOnly Property PupilID_PupilNo_Visible() As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("PupilID_PupilNo")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Invisible
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Default
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Edit Then
-                        ' A pupil number of 0 counts as empty and hides the field in edit mode.
-                        If Me.PupilID_PupilNo = 0 Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        'if it is not edit mode then we must be in datagrid so always show
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 #End Region
 #Region "PupilID_LastName"
-    <VSEditor("tblContact", "LastName", MaxLength:=30)>
-    Public ReadOnly Property PupilID_LastName As String
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return "(LastName Value)"
-            Else
-                Return Me.PupilID_PupilLK?.LastName
-            End If
-        End Get
-    End Property
-    Public ReadOnly Property PupilID_LastName_Label As String
-        Get
-            Dim strResult As String = ""
-            If Me.UserGetLabelDsc("PupilID_LastName", strResult) = False Then
-                strResult = XperiosLanguage.GetLanguageString("LastName", "Last Name")
-            End If
-            Return strResult
-        End Get
-    End Property
 
-    Public ReadOnly Property PupilID_LastName_Visible() As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("PupilID_LastName")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Invisible
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Default
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Edit Then
-                        ' Until the background pupil load completes, this compares Nothing to "".
-                        ' The field stays hidden in edit mode until then.
-                        If Me.PupilID_LastName = "" Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        'if it is not edit mode then we must be in datagrid so always show
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 #End Region
 #Region "PupilID_DietaryNeeds"
-    <VSEditor("tblPupil", "DietaryNeeds", MaxLength:=10000)>
-    Public ReadOnly Property PupilID_DietaryNeeds As String
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return "(DietaryNeeds Value)"
-            Else
-                Return Me.PupilID_PupilLK?.DietaryNeeds
-            End If
-        End Get
-    End Property
-    Public ReadOnly Property PupilID_DietaryNeeds_Label As String
-        Get
-            Dim strResult As String = ""
-            If Me.UserGetLabelDsc("PupilID_DietaryNeeds", strResult) = False Then
-                strResult = XperiosLanguage.GetLanguageString("DietaryNeeds", "Dietary Needs")
-            End If
-            Return strResult
-        End Get
-    End Property
 
-    Public ReadOnly Property PupilID_DietaryNeeds_Visible() As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("PupilID_DietaryNeeds")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Invisible
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Default
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Edit Then
-                        If Me.PupilID_DietaryNeeds = "" Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        'if it is not edit mode then we must be in datagrid so always show
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 #End Region
 #Region "PupilID_MedicalNotes"
-    <VSEditor("tblPupil", "MedicalNotes", MaxLength:=10000)>
-    Public ReadOnly Property PupilID_MedicalNotes As String
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return "(MedicalNotes Value)"
-            Else
-                Return Me.PupilID_PupilLK?.MedicalNotes
-            End If
-        End Get
-    End Property
-    Public ReadOnly Property PupilID_MedicalNotes_Label As String
-        Get
-            Dim strResult As String = ""
-            If Me.UserGetLabelDsc("PupilID_MedicalNotes", strResult) = False Then
-                strResult = XperiosLanguage.GetLanguageString("MedicalNotes", "Medical Notes")
-            End If
-            Return strResult
-        End Get
-    End Property
 
-    Public ReadOnly Property PupilID_MedicalNotes_Visible() As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("PupilID_MedicalNotes")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Invisible
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Default
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Edit Then
-                        If Me.PupilID_MedicalNotes = "" Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        'if it is not edit mode then we must be in datagrid so always show
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 #End Region
 #Region "PupilID_MedicalInformationXML"
-    <VSEditor("tblPupil", "MedicalInformationXML", MaxLength:=10000)>
-    Public ReadOnly Property PupilID_MedicalInformationXML As String
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return "(MedicalInformationXML Value)"
-            Else
-                Return Me.PupilID_PupilLK?.MedicalInformationXML
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property PupilID_MedicalInformationXML_Formatted() As String
-        Get
-            Dim strResult As String = ""
-            ' A user formatter takes precedence. Only otherwise is the raw XML passed through
-            ' FormatXMLContent.
-            If Me.UserGetFormattedValue("PupilID_MedicalInformationXML", strResult) = False Then
-                'default formatting
-                strResult = CoreFunctions.FormatXMLContent(Me.PupilID_MedicalInformationXML)
-            End If
-            Return strResult
-        End Get
-    End Property
-    Public ReadOnly Property PupilID_MedicalInformationXML_Label As String
-        Get
-            Dim strResult As String = ""
-            If Me.UserGetLabelDsc("PupilID_MedicalInformationXML", strResult) = False Then
-                strResult = XperiosLanguage.GetLanguageString("MedicalInformationXML", "Medical Information XML")
-            End If
-            Return strResult
-        End Get
-    End Property
 #End Region
 
 End Class

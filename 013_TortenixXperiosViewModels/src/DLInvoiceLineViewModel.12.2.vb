@@ -6,7 +6,6 @@ Imports Tortenix.Core.ViewModels
 
 
 Partial Public Class DLInvoiceLineViewModel   
-    Inherits ContactLedgerViewModel
 #Region "Lookup References PupilID_PupilLK "
 
 

@@ -6,480 +6,69 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class DLInvoiceLineViewModel
-    Inherits ContactLedgerViewModel
 
 #Region " New LookupValues Accessiors "
 
 #Region " ConsentDate3 (tblPupil) "
-    ''' <summary>
-    ''' Text for the pupil's third consent date. A value from UserGetFormattedValue takes
-    ''' precedence. Otherwise the date goes through the language format string, whose fallback
-    ''' "{0:dd-MMM-yy}" turns 5 March 2024 into "05-Mar-24" under an English culture. With no date
-    ''' the result is an empty string, never Nothing. The other date _Formatted properties follow
-    ''' the same rule.
-    ''' </summary>
-    Public ReadOnly Property PupilID_ConsentDate3_Formatted() As String
-        Get
-            Dim tmp As String = ""
-            If Me.UserGetFormattedValue("PupilID_ConsentDate3", tmp) = False Then
-                If Me.PupilID_ConsentDate3.HasValue() = True Then
-                    tmp = String.Format(XperiosLanguage.GetLanguageString("FormatString_ShortDate_Column", "{0:dd-MMM-yy}"), Me.PupilID_ConsentDate3)
-                End If
-            End If
-            Return tmp
-        End Get
-    End Property
 
-    ''' <summary>
-    ''' A label from UserGetLabelDsc takes precedence. Otherwise the language string keyed
-    ''' "ConsentDate3" is used, with "Consent Date 3" as its fallback. Every _Label property below
-    ''' follows this pattern with its own key and fallback.
-    ''' </summary>
-    Public ReadOnly Property PupilID_ConsentDate3_Label() As String
-        Get
-            Dim Label As String = ""
-            If Me.UserGetLabelDsc("PupilID_ConsentDate3", Label) = False Then
-                Label = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ConsentDate3", "Consent Date 3")
-            End If
-            Return Label
-        End Get
-    End Property
 
-    ''' <summary>
-    ''' An explicit True or False from UserCodeCheckVisibility always wins. Any other result leaves
-    ''' the field visible, except in Search view mode, where a missing date hides it. The _Visible
-    ''' properties below follow this order, each with its own empty test.
-    ''' </summary>
-    Public ReadOnly Property PupilID_ConsentDate3_Visible() As Boolean
-        Get
-            Select Case Me.UserCodeCheckVisibility("PupilID_ConsentDate3")
-                Case TortenixCoreEnums.CheckVisibilityEnum.False
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.True
-                    Return True
-                Case Else
-                    Select Case Me.ViewMode
-                        Case TortenixCoreEnums.ViewModeEnum.Search
-                            If Me.PupilID_ConsentDate3.HasValue() = False Then
-                                Return False
-                            End If
-                    End Select
-            End Select
-            Return True
-        End Get
-    End Property
 
 #End Region
 
 #Region " ConsentDate4 (tblPupil) "
-    <VSEditor("tblPupil", "ConsentDate4")>
-    Public ReadOnly Property PupilID_ConsentDate4() As Date?
-        Get
-            ' Design mode returns a fixed sample date so the designer has a value to format and
-            ' show. At run time a missing pupil lookup gives Nothing rather than a date.
-            ' ConsentDate5 and ConsentDate6 split the same way.
-            If Not Me.IsDesignMode() Then
-                Return Me.PupilID_PupilLK?.ConsentDate4
-            Else
-                Return "01-Jan-2000"
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property PupilID_ConsentDate4_Formatted() As String
-        Get
-            Dim tmp As String = ""
-            If Me.UserGetFormattedValue("PupilID_ConsentDate4", tmp) = False Then
-                If Me.PupilID_ConsentDate4.HasValue() = True Then
-                    tmp = String.Format(XperiosLanguage.GetLanguageString("FormatString_ShortDate_Column", "{0:dd-MMM-yy}"), Me.PupilID_ConsentDate4)
-                End If
-            End If
-            Return tmp
-        End Get
-    End Property
 
-    Public ReadOnly Property PupilID_ConsentDate4_Label() As String
-        Get
-            Dim Label As String = ""
-            If Me.UserGetLabelDsc("PupilID_ConsentDate4", Label) = False Then
-                Label = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ConsentDate4", "Consent Date 4")
-            End If
-            Return Label
-        End Get
-    End Property
 
-    Public ReadOnly Property PupilID_ConsentDate4_Visible() As Boolean
-        Get
-            Select Case Me.UserCodeCheckVisibility("PupilID_ConsentDate4")
-                Case TortenixCoreEnums.CheckVisibilityEnum.False
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.True
-                    Return True
-                Case Else
-                    Select Case Me.ViewMode
-                        Case TortenixCoreEnums.ViewModeEnum.Search
-                            If Me.PupilID_ConsentDate4.HasValue() = False Then
-                                Return False
-                            End If
-                    End Select
-            End Select
-            Return True
-        End Get
-    End Property
 
 #End Region
 
 #Region " ConsentDate5 (tblPupil) "
-    <VSEditor("tblPupil", "ConsentDate5")>
-    Public ReadOnly Property PupilID_ConsentDate5() As Date?
-        Get
-            If Not Me.IsDesignMode() Then
-                Return Me.PupilID_PupilLK?.ConsentDate5
-            Else
-                Return "01-Jan-2000"
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property PupilID_ConsentDate5_Formatted() As String
-        Get
-            Dim tmp As String = ""
-            If Me.UserGetFormattedValue("PupilID_ConsentDate5", tmp) = False Then
-                If Me.PupilID_ConsentDate5.HasValue() = True Then
-                    tmp = String.Format(XperiosLanguage.GetLanguageString("FormatString_ShortDate_Column", "{0:dd-MMM-yy}"), Me.PupilID_ConsentDate5)
-                End If
-            End If
-            Return tmp
-        End Get
-    End Property
 
-    Public ReadOnly Property PupilID_ConsentDate5_Label() As String
-        Get
-            Dim Label As String = ""
-            If Me.UserGetLabelDsc("PupilID_ConsentDate5", Label) = False Then
-                Label = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ConsentDate5", "Consent Date 5")
-            End If
-            Return Label
-        End Get
-    End Property
 
-    Public ReadOnly Property PupilID_ConsentDate5_Visible() As Boolean
-        Get
-            Select Case Me.UserCodeCheckVisibility("PupilID_ConsentDate5")
-                Case TortenixCoreEnums.CheckVisibilityEnum.False
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.True
-                    Return True
-                Case Else
-                    Select Case Me.ViewMode
-                        Case TortenixCoreEnums.ViewModeEnum.Search
-                            If Me.PupilID_ConsentDate5.HasValue() = False Then
-                                Return False
-                            End If
-                    End Select
-            End Select
-            Return True
-        End Get
-    End Property
 
 #End Region
 
 #Region " ConsentDate6 (tblPupil) "
-    <VSEditor("tblPupil", "ConsentDate6")>
-    Public ReadOnly Property PupilID_ConsentDate6() As Date?
-        Get
-            If Not Me.IsDesignMode() Then
-                Return Me.PupilID_PupilLK?.ConsentDate6
-            Else
-                Return "01-Jan-2000"
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property PupilID_ConsentDate6_Formatted() As String
-        Get
-            Dim tmp As String = ""
-            If Me.UserGetFormattedValue("PupilID_ConsentDate6", tmp) = False Then
-                If Me.PupilID_ConsentDate6.HasValue() = True Then
-                    tmp = String.Format(XperiosLanguage.GetLanguageString("FormatString_ShortDate_Column", "{0:dd-MMM-yy}"), Me.PupilID_ConsentDate6)
-                End If
-            End If
-            Return tmp
-        End Get
-    End Property
 
-    Public ReadOnly Property PupilID_ConsentDate6_Label() As String
-        Get
-            Dim Label As String = ""
-            If Me.UserGetLabelDsc("PupilID_ConsentDate6", Label) = False Then
-                Label = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ConsentDate6", "Consent Date 6")
-            End If
-            Return Label
-        End Get
-    End Property
 
-    Public ReadOnly Property PupilID_ConsentDate6_Visible() As Boolean
-        Get
-            Select Case Me.UserCodeCheckVisibility("PupilID_ConsentDate6")
-                Case TortenixCoreEnums.CheckVisibilityEnum.False
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.True
-                    Return True
-                Case Else
-                    Select Case Me.ViewMode
-                        Case TortenixCoreEnums.ViewModeEnum.Search
-                            If Me.PupilID_ConsentDate6.HasValue() = False Then
-                                Return False
-                            End If
-                    End Select
-            End Select
-            Return True
-        End Get
-    End Property
 
 #End Region
 
 #Region " ConsentGiven1 (tblPupil) "
-    <VSEditor("tblPupil", "ConsentGiven1")>
-    Public ReadOnly Property PupilID_ConsentGiven1() As Boolean
-        Get
-            If Not Me.IsDesignMode() Then
-                Return Me.PupilID_PupilLK?.ConsentGiven1
-            Else
-                Return False
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property PupilID_ConsentGiven1_Label() As String
-        Get
-            Dim Label As String = ""
-            If Me.UserGetLabelDsc("PupilID_ConsentGiven1", Label) = False Then
-                Label = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ConsentGiven1", "Consent Given 1")
-            End If
-            Return Label
-        End Get
-    End Property
 
-    ''' <summary>
-    ''' The Search case holds no test. A Boolean always has a value, so the flag is visible unless
-    ''' UserCodeCheckVisibility returns False. The same holds for every ConsentGiven flag.
-    ''' </summary>
-    Public ReadOnly Property PupilID_ConsentGiven1_Visible() As Boolean
-        Get
-            Select Case Me.UserCodeCheckVisibility("PupilID_ConsentGiven1")
-                Case TortenixCoreEnums.CheckVisibilityEnum.False
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.True
-                    Return True
-                Case Else
-                    Select Case Me.ViewMode
-                        Case TortenixCoreEnums.ViewModeEnum.Search
-                    End Select
-            End Select
-            Return True
-        End Get
-    End Property
 
 #End Region
 
 #Region " ConsentGiven2 (tblPupil) "
-    <VSEditor("tblPupil", "ConsentGiven2")>
-    Public ReadOnly Property PupilID_ConsentGiven2() As Boolean
-        Get
-            If Not Me.IsDesignMode() Then
-                Return Me.PupilID_PupilLK?.ConsentGiven2
-            Else
-                Return False
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property PupilID_ConsentGiven2_Label() As String
-        Get
-            Dim Label As String = ""
-            If Me.UserGetLabelDsc("PupilID_ConsentGiven2", Label) = False Then
-                Label = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ConsentGiven2", "Consent Given 2")
-            End If
-            Return Label
-        End Get
-    End Property
 
-    Public ReadOnly Property PupilID_ConsentGiven2_Visible() As Boolean
-        Get
-            Select Case Me.UserCodeCheckVisibility("PupilID_ConsentGiven2")
-                Case TortenixCoreEnums.CheckVisibilityEnum.False
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.True
-                    Return True
-                Case Else
-                    Select Case Me.ViewMode
-                        Case TortenixCoreEnums.ViewModeEnum.Search
-                    End Select
-            End Select
-            Return True
-        End Get
-    End Property
 
 #End Region
 
 #Region " ConsentGiven3 (tblPupil) "
-    <VSEditor("tblPupil", "ConsentGiven3")>
-    Public ReadOnly Property PupilID_ConsentGiven3() As Boolean
-        Get
-            If Not Me.IsDesignMode() Then
-                Return Me.PupilID_PupilLK?.ConsentGiven3
-            Else
-                Return False
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property PupilID_ConsentGiven3_Label() As String
-        Get
-            Dim Label As String = ""
-            If Me.UserGetLabelDsc("PupilID_ConsentGiven3", Label) = False Then
-                Label = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ConsentGiven3", "Consent Given 3")
-            End If
-            Return Label
-        End Get
-    End Property
 
-    Public ReadOnly Property PupilID_ConsentGiven3_Visible() As Boolean
-        Get
-            Select Case Me.UserCodeCheckVisibility("PupilID_ConsentGiven3")
-                Case TortenixCoreEnums.CheckVisibilityEnum.False
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.True
-                    Return True
-                Case Else
-                    Select Case Me.ViewMode
-                        Case TortenixCoreEnums.ViewModeEnum.Search
-                    End Select
-            End Select
-            Return True
-        End Get
-    End Property
 
 #End Region
 
 #Region " ConsentGiven4 (tblPupil) "
-    <VSEditor("tblPupil", "ConsentGiven4")>
-    Public ReadOnly Property PupilID_ConsentGiven4() As Boolean
-        Get
-            If Not Me.IsDesignMode() Then
-                Return Me.PupilID_PupilLK?.ConsentGiven4
-            Else
-                Return False
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property PupilID_ConsentGiven4_Label() As String
-        Get
-            Dim Label As String = ""
-            If Me.UserGetLabelDsc("PupilID_ConsentGiven4", Label) = False Then
-                Label = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ConsentGiven4", "Consent Given 4")
-            End If
-            Return Label
-        End Get
-    End Property
 
-    Public ReadOnly Property PupilID_ConsentGiven4_Visible() As Boolean
-        Get
-            Select Case Me.UserCodeCheckVisibility("PupilID_ConsentGiven4")
-                Case TortenixCoreEnums.CheckVisibilityEnum.False
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.True
-                    Return True
-                Case Else
-                    Select Case Me.ViewMode
-                        Case TortenixCoreEnums.ViewModeEnum.Search
-                    End Select
-            End Select
-            Return True
-        End Get
-    End Property
 
 #End Region
 
 #Region " ConsentGiven5 (tblPupil) "
-    <VSEditor("tblPupil", "ConsentGiven5")>
-    Public ReadOnly Property PupilID_ConsentGiven5() As Boolean
-        Get
-            If Not Me.IsDesignMode() Then
-                Return Me.PupilID_PupilLK?.ConsentGiven5
-            Else
-                Return False
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property PupilID_ConsentGiven5_Label() As String
-        Get
-            Dim Label As String = ""
-            If Me.UserGetLabelDsc("PupilID_ConsentGiven5", Label) = False Then
-                Label = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ConsentGiven5", "Consent Given 5")
-            End If
-            Return Label
-        End Get
-    End Property
 
-    Public ReadOnly Property PupilID_ConsentGiven5_Visible() As Boolean
-        Get
-            Select Case Me.UserCodeCheckVisibility("PupilID_ConsentGiven5")
-                Case TortenixCoreEnums.CheckVisibilityEnum.False
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.True
-                    Return True
-                Case Else
-                    Select Case Me.ViewMode
-                        Case TortenixCoreEnums.ViewModeEnum.Search
-                    End Select
-            End Select
-            Return True
-        End Get
-    End Property
 
 #End Region
 
 #Region " ConsentGiven6 (tblPupil) "
-    <VSEditor("tblPupil", "ConsentGiven6")>
-    Public ReadOnly Property PupilID_ConsentGiven6() As Boolean
-        Get
-            If Not Me.IsDesignMode() Then
-                Return Me.PupilID_PupilLK?.ConsentGiven6
-            Else
-                Return False
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property PupilID_ConsentGiven6_Label() As String
-        Get
-            Dim Label As String = ""
-            If Me.UserGetLabelDsc("PupilID_ConsentGiven6", Label) = False Then
-                Label = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ConsentGiven6", "Consent Given 6")
-            End If
-            Return Label
-        End Get
-    End Property
 
-    Public ReadOnly Property PupilID_ConsentGiven6_Visible() As Boolean
-        Get
-            Select Case Me.UserCodeCheckVisibility("PupilID_ConsentGiven6")
-                Case TortenixCoreEnums.CheckVisibilityEnum.False
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.True
-                    Return True
-                Case Else
-                    Select Case Me.ViewMode
-                        Case TortenixCoreEnums.ViewModeEnum.Search
-                    End Select
-            End Select
-            Return True
-        End Get
-    End Property
 
 #End Region
 
@@ -580,26 +169,7 @@ Partial Public Class DLInvoiceLineViewModel
 #End Region
 
 #Region " Remission_RemissionDsc (tblRemission) "
-    <VSEditor("tblRemission", "RemissionDsc", MaxLength:=50)>
-    Public ReadOnly Property Remission_RemissionDsc() As String
-        Get
-            If Not Me.IsDesignMode() Then
-                Return Me.Remission_RemissionLK?.RemissionDsc
-            Else
-                Return "(RemissionDsc Value)"
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property Remission_RemissionDsc_Label() As String
-        Get
-            Dim Label As String = ""
-            If Me.UserGetLabelDsc("Remission_RemissionDsc", Label) = False Then
-                Label = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("RemissionDsc", "Remission")
-            End If
-            Return Label
-        End Get
-    End Property
 
     Public ReadOnly Property Remission_RemissionDsc_Visible() As Boolean
         Get

@@ -4,7 +4,6 @@ Imports System.ComponentModel
 
 
 Partial Public Class DLInvoiceLineViewModel
-    Inherits ContactLedgerViewModel
    
 #Region "BTable Fields"
     ''' <summary>

@@ -10,8 +10,7 @@ Imports Tortenix.Xperios.Shared.ViewModels
 ''' type lookup and is read-only here, except the service type lookup itself. Each field has a
 ''' label, and some have formatted text and a visibility rule that user code can override.
 ''' </summary>
-Public Class DLInvoiceLineViewModel
-    Inherits ContactLedgerViewModel
+Public Partial Class DLInvoiceLineViewModel
 
 #Region "ContactLedger"
 #Region "Remission"

@@ -15,8 +15,7 @@ Imports System.Threading
 ''' all members of one set, and it must match the stored settings, or a saved override no longer
 ''' applies.
 ''' </summary>
-Public Class DLInvoiceLineViewModel
-    Inherits ContactLedgerViewModel
+Public Partial Class DLInvoiceLineViewModel
 
 #Region "Properties"
 

@@ -1,8 +1,7 @@
 Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
-Public Class DLInvoiceLineViewModel
-       Inherits ContactLedgerViewModel
+Public Partial Class DLInvoiceLineViewModel
 
 
        ''' <summary>
@@ -88,18 +87,6 @@ Public Class DLInvoiceLineViewModel
        End Property
 
        Private _IsCalculating As Boolean
-       ''' <summary>
-       ''' Setting this raises no change notification. It only gates recalculation in
-       ''' PropertyModified.
-       ''' </summary>
-       Public Property IsCalculating As Boolean
-           Get
-               Return _IsCalculating
-           End Get
-           Set(value As Boolean)
-               _IsCalculating = value
-           End Set
-       End Property
 
        Public Overrides ReadOnly Property TransValue_Label As String
            Get
@@ -324,7 +311,6 @@ Public Class DLInvoiceLineViewModel
            End Get
        End Property
 
-       Private m_RemissionAllow As Boolean
        Public Property AllowRemissionSelection As Boolean
            Get
                Return m_RemissionAllow

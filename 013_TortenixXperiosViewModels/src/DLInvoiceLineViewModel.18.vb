@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class DLInvoiceLineViewModel
-    Inherits ContactLedgerViewModel
 
     ''' <summary>
     ''' For "ServiceType", the offered entries depend on the invoice's type. Each item is treated as

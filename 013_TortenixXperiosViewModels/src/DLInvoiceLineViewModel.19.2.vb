@@ -3,239 +3,18 @@ Imports Tortenix.Core.ViewModels
 Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class DLInvoiceLineViewModel
-    Inherits ContactLedgerViewModel
 #Region "tblServiceType Fields"
 
-    ''' <summary>
-    ''' Each visibility property maps the user's setting the same way. Hidden and any value not
-    ''' listed below give False. VisibleAsInEditor gives True. The start date option flags have no
-    ''' mode rule, so VisibleDependsOnMode always shows them.
-    ''' </summary>
-    Public ReadOnly Property ServiceType_StartDateOption_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("ServiceType_StartDateOption")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleAsInEditor
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleDependsOnMode
-                    Return True
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
-    Public ReadOnly Property ServiceType_StartDateOption_StartASAP_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("ServiceType_StartDateOption_StartASAP")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleAsInEditor
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleDependsOnMode
-                    Return True
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
-    Public ReadOnly Property ServiceType_StartDateOption_StartNextHalfTerm_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("ServiceType_StartDateOption_StartNextHalfTerm")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleAsInEditor
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleDependsOnMode
-                    Return True
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
-    Public ReadOnly Property ServiceType_StartDateOption_StartNextTerm_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("ServiceType_StartDateOption_StartNextTerm")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleAsInEditor
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleDependsOnMode
-                    Return True
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
-    ''' <summary>
-    ''' Read-only mirror of the service type lookup. Null-propagation through
-    ''' ServiceType_ServiceTypeLK makes every field fall back to its default when no service type is
-    ''' loaded.
-    ''' </summary>
-    <VSEditor("tblServiceType", "StartDateOverrun")>
-    Public ReadOnly Property ServiceType_StartDateOverrun As Byte
-        Get
-            ' In the designer a fixed sample value is returned so the layout has something to
-            ' show, and the lookup is never touched.
-            If Bootstrapper.IsDesignMode Then Return 1
-            ' CByte keeps the fallback a Byte, so the If result is Byte and needs no narrowing
-            ' conversion back to the property type.
-            Return If(ServiceType_ServiceTypeLK?.StartDateOverrun, CByte(0))
-        End Get
-    End Property
-    Public ReadOnly Property ServiceType_StartDateOverrun_Label As String
-        Get
-            Dim result As String = ""
-            ' A user-defined label takes precedence. Otherwise the language string keyed by the
-            ' field name is used, with the English text as its fallback.
-            If UserGetLabelDsc("ServiceType_StartDateOverrun", result) Then Return result
-            Return XperiosLanguage.GetLanguageString("StartDateOverrun", "Start Date Overrun")
-        End Get
-    End Property
 
-    Public ReadOnly Property ServiceType_StartDateOverrun_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("ServiceType_StartDateOverrun")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleAsInEditor
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleDependsOnMode
-                    ' Every view mode shows this field. Only some fields hide themselves in edit
-                    ' mode when they are empty.
-                    Select Case ViewMode
-                        Case Else
-                            Return True
-                    End Select
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
-    <VSEditor("tblServiceType", "InvoiceFrequency", MaxLength:=1)>
-    Public ReadOnly Property ServiceType_InvoiceFrequency As String
-        Get
-            ' Design mode returns "T" so the formatted value shows "Termly".
-            If Bootstrapper.IsDesignMode Then Return "T"
-            Return ServiceType_ServiceTypeLK?.InvoiceFrequency
-        End Get
-    End Property
 
-    Public ReadOnly Property ServiceType_InvoiceFrequency_Formatted As String
-        Get
-            Dim result As String = ""
-            ' A user-supplied formatted value wins over the built-in code mapping.
-            If UserGetFormattedValue("ServiceType_InvoiceFrequency", result) Then Return result
-            ' A missing frequency formats as an empty string rather than Nothing.
-            If ServiceType_InvoiceFrequency Is Nothing Then Return ""
-            ' Only the exact upper-case codes "T" and "Y" are recognised. Any other code,
-            ' including lower case, formats as an empty string.
-            Select Case ServiceType_InvoiceFrequency
-                Case "T"
-                    Return "Termly"
-                Case "Y"
-                    Return "Yearly"
-                Case Else
-                    Return ""
-            End Select
-        End Get
-    End Property
 
-    Public ReadOnly Property ServiceType_InvoiceFrequency_Label As String
-        Get
-            Dim result As String = ""
-            If UserGetLabelDsc("ServiceType_InvoiceFrequency", result) Then Return result
-            Return XperiosLanguage.GetLanguageString("InvoiceFrequency", "Invoice Frequency")
-        End Get
-    End Property
 
-    Public ReadOnly Property ServiceType_InvoiceFrequency_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("ServiceType_InvoiceFrequency")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleAsInEditor
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleDependsOnMode
-                    Select Case ViewMode
-                        Case TortenixCoreEnums.ViewModeEnum.Edit
-                            ' In edit mode an empty frequency hides the field. VB string equality
-                            ' treats Nothing as "", so a missing service type also hides it.
-                            If ServiceType_InvoiceFrequency = "" Then Return False
-                            Return True
-                        Case Else
-                            Return True
-                    End Select
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
-    Public ReadOnly Property ServiceType_InvoiceFrequency_Termly_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("ServiceType_InvoiceFrequency_Termly")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleAsInEditor
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleDependsOnMode
-                    Return True
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
-    Public ReadOnly Property ServiceType_InvoiceFrequency_Yearly_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("ServiceType_InvoiceFrequency_Yearly")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleAsInEditor
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleDependsOnMode
-                    Return True
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
-    <VSEditor("tblServiceType", "AutoSchedule")>
-    Public ReadOnly Property ServiceType_AutoSchedule As Boolean
-        Get
-            If Bootstrapper.IsDesignMode Then Return False
-            Return If(ServiceType_ServiceTypeLK?.AutoSchedule, False)
-        End Get
-    End Property
-    Public ReadOnly Property ServiceType_AutoSchedule_Label As String
-        Get
-            Dim result As String = ""
-            If UserGetLabelDsc("ServiceType_AutoSchedule", result) Then Return result
-            Return XperiosLanguage.GetLanguageString("AutoSchedule", "Auto Schedule")
-        End Get
-    End Property
 
-    Public ReadOnly Property ServiceType_AutoSchedule_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("ServiceType_AutoSchedule")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleAsInEditor
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleDependsOnMode
-                    Select Case ViewMode
-                        Case Else
-                            Return True
-                    End Select
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
     <VSEditor("tblServiceType", "ProgressPupilsDiscountsReApply")>
     Public ReadOnly Property ServiceType_ProgressPupilsDiscountsReApply As Boolean
         Get
@@ -268,142 +47,11 @@ Partial Public Class DLInvoiceLineViewModel
             End Select
         End Get
     End Property
-    <VSEditor("tblServiceType", "IncludeTimeInOfferEmails")>
-    Public ReadOnly Property ServiceType_IncludeTimeInOfferEmails As Boolean
-        Get
-            If Bootstrapper.IsDesignMode Then Return False
-            Return If(ServiceType_ServiceTypeLK?.IncludeTimeInOfferEmails, False)
-        End Get
-    End Property
-    Public ReadOnly Property ServiceType_IncludeTimeInOfferEmails_Label As String
-        Get
-            Dim result As String = ""
-            If UserGetLabelDsc("ServiceType_IncludeTimeInOfferEmails", result) Then Return result
-            Return XperiosLanguage.GetLanguageString("IncludeTimeInOfferEmails", "Include Time In Offer Emails")
-        End Get
-    End Property
 
-    Public ReadOnly Property ServiceType_IncludeTimeInOfferEmails_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("ServiceType_IncludeTimeInOfferEmails")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleAsInEditor
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleDependsOnMode
-                    Select Case ViewMode
-                        Case Else
-                            Return True
-                    End Select
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
-    <VSEditor("tblServiceType", "AllowOrganisations")>
-    Public ReadOnly Property ServiceType_AllowOrganisations As Boolean
-        Get
-            If Bootstrapper.IsDesignMode Then Return False
-            Return If(ServiceType_ServiceTypeLK?.AllowOrganisations, False)
-        End Get
-    End Property
-    Public ReadOnly Property ServiceType_AllowOrganisations_Label As String
-        Get
-            Dim result As String = ""
-            If UserGetLabelDsc("ServiceType_AllowOrganisations", result) Then Return result
-            Return XperiosLanguage.GetLanguageString("AllowOrganisations", "Allow Organisations")
-        End Get
-    End Property
 
-    Public ReadOnly Property ServiceType_AllowOrganisations_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("ServiceType_AllowOrganisations")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleAsInEditor
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleDependsOnMode
-                    Select Case ViewMode
-                        Case Else
-                            Return True
-                    End Select
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
-    <VSEditor("tblServiceType", "AllowIndividuals")>
-    Public ReadOnly Property ServiceType_AllowIndividuals As Boolean
-        Get
-            If Bootstrapper.IsDesignMode Then Return False
-            Return If(ServiceType_ServiceTypeLK?.AllowIndividuals, False)
-        End Get
-    End Property
-    Public ReadOnly Property ServiceType_AllowIndividuals_Label As String
-        Get
-            Dim result As String = ""
-            If UserGetLabelDsc("ServiceType_AllowIndividuals", result) Then Return result
-            Return XperiosLanguage.GetLanguageString("AllowIndividuals", "Allow Individuals")
-        End Get
-    End Property
 
-    Public ReadOnly Property ServiceType_AllowIndividuals_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("ServiceType_AllowIndividuals")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleAsInEditor
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleDependsOnMode
-                    Select Case ViewMode
-                        Case Else
-                            Return True
-                    End Select
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
-    <VSEditor("tblServiceType", "TeacherActivityType")>
-    Public ReadOnly Property ServiceType_TeacherActivityType As Guid?
-        Get
-            ' Design mode returns a non-null Guid, so the edit-mode HasValue check below shows the
-            ' field in the designer.
-            If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Return ServiceType_ServiceTypeLK?.TeacherActivityType
-        End Get
-    End Property
 
-    Public ReadOnly Property ServiceType_TeacherActivityType_Label As String
-        Get
-            Dim result As String = ""
-            If UserGetLabelDsc("ServiceType_TeacherActivityType", result) Then Return result
-            Return XperiosLanguage.GetLanguageString("TeacherActivityType", "Teacher Activity Type")
-        End Get
-    End Property
 
-    Public ReadOnly Property ServiceType_TeacherActivityType_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("ServiceType_TeacherActivityType")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleAsInEditor
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleDependsOnMode
-                    Select Case ViewMode
-                        Case TortenixCoreEnums.ViewModeEnum.Edit
-                            ' In edit mode the field is hidden when the service type has no
-                            ' teacher activity type or no service type is loaded.
-                            If ServiceType_TeacherActivityType.HasValue = False Then Return False
-                            Return True
-                        Case Else
-                            Return True
-                    End Select
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
     <VSEditor("tblServiceType", "UseGenericEmailForSLA")>
     Public ReadOnly Property ServiceType_UseGenericEmailForSLA As Boolean
         Get
@@ -511,44 +159,8 @@ Partial Public Class DLInvoiceLineViewModel
             End Select
         End Get
     End Property
-    <VSEditor("tblServiceType", "SignTandCsText", MaxLength:=4000)>
-    Public ReadOnly Property ServiceType_SignTandCsText As String
-        Get
-            If Bootstrapper.IsDesignMode Then Return "(SignTandCsText Value)"
-            Return ServiceType_ServiceTypeLK?.SignTandCsText
-        End Get
-    End Property
 
-    Public ReadOnly Property ServiceType_SignTandCsText_Label As String
-        Get
-            Dim result As String = ""
-            If UserGetLabelDsc("ServiceType_SignTandCsText", result) Then Return result
-            Return XperiosLanguage.GetLanguageString("SignTandCsText", "Sign Tand Cs Text")
-        End Get
-    End Property
 
-    Public ReadOnly Property ServiceType_SignTandCsText_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("ServiceType_SignTandCsText")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleAsInEditor
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleDependsOnMode
-                    Select Case ViewMode
-                        Case TortenixCoreEnums.ViewModeEnum.Edit
-                            ' Both a null and an empty text hide the field in edit mode, because
-                            ' VB string comparison treats Nothing as "".
-                            If ServiceType_SignTandCsText = "" Then Return False
-                            Return True
-                        Case Else
-                            Return True
-                    End Select
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
     <VSEditor("tblServiceType", "Archive")>
     Public ReadOnly Property ServiceType_Archive As Boolean
         Get
@@ -556,31 +168,7 @@ Partial Public Class DLInvoiceLineViewModel
             Return If(ServiceType_ServiceTypeLK?.Archive, False)
         End Get
     End Property
-    Public ReadOnly Property ServiceType_Archive_Label As String
-        Get
-            Dim result As String = ""
-            If UserGetLabelDsc("ServiceType_Archive", result) Then Return result
-            Return XperiosLanguage.GetLanguageString("Archive", "Archive")
-        End Get
-    End Property
 
-    Public ReadOnly Property ServiceType_Archive_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("ServiceType_Archive")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleAsInEditor
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleDependsOnMode
-                    Select Case ViewMode
-                        Case Else
-                            Return True
-                    End Select
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
 #End Region
 #Region "tblSubsidy Fields"
@@ -674,24 +262,7 @@ Partial Public Class DLInvoiceLineViewModel
         End Get
     End Property
 
-    <VSEditor("tblSubsidy", "SubsidyDsc", MaxLength:=50)>
-    Public ReadOnly Property Subsidy_SubsidyDsc As String
-        Get
-            If Bootstrapper.IsDesignMode Then Return "(SubsidyDsc Value)"
-            ' Read from the resolved lookup row. It is Nothing when Subsidy is empty or no
-            ' matching row is found.
-            Return Subsidy_SubsidyLK?.SubsidyDsc
-        End Get
-    End Property
 
-    Public ReadOnly Property Subsidy_SubsidyDsc_Label As String
-        Get
-            Dim result As String = ""
-            If UserGetLabelDsc("Subsidy_SubsidyDsc", result) Then Return result
-            ' The label key is the field name, but its English fallback is just "Subsidy".
-            Return XperiosLanguage.GetLanguageString("SubsidyDsc", "Subsidy")
-        End Get
-    End Property
 
 
 #End Region

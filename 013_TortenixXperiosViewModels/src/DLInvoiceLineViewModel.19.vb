@@ -5,7 +5,6 @@ Imports System.Threading
 Imports SkiaSharp
 
 Partial Public Class DLInvoiceLineViewModel
-    Inherits ContactLedgerViewModel
 
 
 #Region "Properties"

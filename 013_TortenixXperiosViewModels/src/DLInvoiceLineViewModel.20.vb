@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class DLInvoiceLineViewModel
-    Inherits ContactLedgerViewModel
 
 
     Public Overrides Async Function RefreshItemAsync(id As Integer, dependantsMask As Integer) As Task(Of ServerReplyContext)
@@ -86,12 +85,6 @@ Partial Public Class DLInvoiceLineViewModel
         Return _reply
     End Function
 
-    Public Overrides Async Function LoadLookupsAsync() As Task(Of Boolean)
-        Await LoadLookupListsAsync()
-        ' Always reports True, whatever LoadLookupListsAsync did.
-        LookupsLoaded = True
-        Return True
-    End Function
 
     Public Async Function LoadPupilLookupAsync() As Task
         Await EnsurePupilID_PupilLKLoadedAsync()

@@ -7,7 +7,6 @@ Imports Tortenix.Xperios.Shared.DataProxy
 Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class DLInvoiceLineViewModel
-    Inherits ContactLedgerViewModel
 
 
 #Region "Actions"
@@ -107,10 +106,6 @@ Partial Public Class DLInvoiceLineViewModel
 
     End Sub
 
-    Public Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
-        If ItemModel Is Nothing Then Return Await GetItemAsync(0)
-        Return New ServerReplyContext
-    End Function
 
 
     Public Overrides Async Function GetItemAsync(pItemID As Guid) As Task(Of ServerReplyContext)

@@ -3,8 +3,7 @@ Imports Tortenix.Xperios.ClientServices
 Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
-Public Class DLInvoiceLineViewModel
-    Inherits ContactLedgerViewModel
+Public Partial Class DLInvoiceLineViewModel
 
 
 
@@ -191,8 +190,5 @@ Public Class DLInvoiceLineViewModel
         End If
     End Function
 
-    Public Overrides Async Function EnsureSubsidyTransLineID_DLInvoiceLineLKLoadedAsync() As Task
-        Await SubsidyTransLineID_DLInvoiceLineLookUp()
-    End Function
 
 End Class

@@ -1,7 +1,7 @@
 Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
-Public Partial Class DLInvoiceLineViewModel : Inherits ContactLedgerViewModel
+Public Partial Class DLInvoiceLineViewModel
 
 
 #Region "Generated Methods: Remission"

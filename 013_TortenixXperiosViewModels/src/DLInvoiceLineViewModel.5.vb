@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.ViewModels.XperiosPopup
 Imports Tortenix.Xperios.Client
 
 Partial Public Class DLInvoiceLineViewModel
-    Inherits ContactLedgerViewModel
 
     Private _calculationLock As New Object()
     Public Property IsCalculating As Boolean = False

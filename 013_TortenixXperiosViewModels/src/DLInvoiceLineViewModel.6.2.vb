@@ -7,62 +7,20 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Models.DLInvoiceLineStorageModel
 
-Public Class DLInvoiceLineViewModel
-    Inherits ContactLedgerViewModel
+Public Partial Class DLInvoiceLineViewModel
 
 
 #Region "Properties"
 
 #Region "Visibility"
 
-    ''' <summary>
-    ''' For adjustment entries the cost is hidden only when the adjustment type is set to
-    ''' RateChangeOnly. An unset type still shows it.
-    ''' </summary>
-    Public ReadOnly Property Cost_Visible As Boolean
-        Get
-            Select Case UseAs
-                Case UseAsEnum.DLCreditAdjustmentEntry, UseAsEnum.DLDebitAdjustmentEntry
-                    Return Not CreditAdjustmentType.HasValue OrElse CreditAdjustmentType.Value <> CreditAdjustmentTypeEnum.RateChangeOnly
-                Case Else
-                    Return True
 
-            End Select
-
-        End Get
-
-    End Property
-
-    ''' <summary>
-    ''' Adjustment entries never show the sibling discount. Attendance-only lines show it only
-    ''' when they have a parent, and all other lines follow ApplySiblingDiscount.
-    ''' </summary>
-    Public ReadOnly Property SiblingDiscount_Visible As Boolean
-        Get
-            Select Case UseAs
-                Case UseAsEnum.DLCreditAdjustmentEntry, UseAsEnum.DLDebitAdjustmentEntry
-                    Return False
-                Case DLInvoiceLineViewModel.UseAsEnum.AttendanceOnlyLine
-                    Return Not IsNothing(ParentId)
-                Case Else
-                    Return ApplySiblingDiscount
-
-            End Select
-
-        End Get
-
-    End Property
 
 
 #End Region '/Visibility
 
 #Region "Read Only Calculated Properties"
 
-    ''' <summary>
-    ''' Credit adjustment lines read their sibling discount type and value from this parent, so
-    ''' it must be set before their discounts are calculated.
-    ''' </summary>
-    Public ReadOnly Property ParentDLInvoiceLineViewModel As DLInvoiceLineViewModel
 
     Public ReadOnly Property RegisterStartTime_FormattedNullable As String
         Get

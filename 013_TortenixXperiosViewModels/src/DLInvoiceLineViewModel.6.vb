@@ -7,7 +7,6 @@ Imports Tortenix.Xperios.Core
 
 
 Partial Public Class DLInvoiceLineViewModel
-    Inherits ContactLedgerViewModel
 
 #Region "VS_IGNORE"
 #Region "Linked Data - ActivityRate"

@@ -3,8 +3,7 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 Imports System.Data.Common
 
-Public Class DLInvoiceLineViewModel
-    Inherits ContactLedgerViewModel
+Public Partial Class DLInvoiceLineViewModel
 
 
 #Region "Post Invoice Line"
@@ -98,18 +97,7 @@ Public Class DLInvoiceLineViewModel
 #End Region
 
 #Region "GetItemAsync"
-    Public Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
-        If Me.ItemModel Is Nothing Then
-            Return Await Me.GetItemAsync(0)
-        Else
-            Return New ServerReplyContext
-        End If
-    End Function
 
-    Public Overrides Async Function GetItemAsync(_IncludeDependantsMask As Integer) As Task(Of ServerReplyContext)
-        ' The line's own TransLineID is the reference ID.
-        Return Await Me.GetItemAsync(Me.TransLineID, _IncludeDependantsMask)
-    End Function
 
     Public Overrides Async Function GetItemAsync(_ReferenceID As Integer, _IncludeDependantsMask As Integer) As Task(Of ServerReplyContext)
         Dim _ServerReplyContext As ServerModelReplyContext(Of DLInvoiceLineModel)
@@ -169,11 +157,6 @@ Public Class DLInvoiceLineViewModel
 
     End Function
 
-    Public Overrides Async Function LoadLinkedTablesAsync() As Task(Of ServerReplyContext)
-        'NOOP
-        Return Await System.Threading.Tasks.Task.FromResult(New ServerReplyContext)
-
-    End Function
 
 
     Public Overrides Async Function SaveLinkedTablesAsync() As Task(Of ServerReplyContext)

@@ -2,7 +2,6 @@ Imports System.Threading.Tasks
 Imports Tortenix.Xperios.Client
 
 Partial Public Class DLInvoiceLineViewModel
-    Inherits ContactLedgerViewModel
 
     ''' <summary>
     ''' UserCode Visibility "ActivityRate_BillingMethod" - "Visible" 

@@ -4,7 +4,6 @@ Imports Tortenix.Core.ViewModels
 Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class DLInvoiceLineViewModel
-    Inherits ContactLedgerViewModel
 
 #Region "Properties(LKSubsidyTransLine)"
 

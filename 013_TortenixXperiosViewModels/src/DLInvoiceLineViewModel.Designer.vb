@@ -4,7 +4,6 @@ Imports HtmlAgilityPack
 Imports Tortenix.Xperios.Models
 Imports System.ComponentModel
 Partial Public Class DLInvoiceLineViewModel
-    Inherits ContactLedgerViewModel
 
 #Region "Navigation"
 #Region "tblServiceType"
@@ -29,53 +28,10 @@ Partial Public Class DLInvoiceLineViewModel
         End Get
     End Property
 
-    <VSEditor("tblServiceType", "ServiceTypeCategory")>
-    Public ReadOnly Property ServiceType_ServiceTypeCategory As [Byte]
-        Get
-            If Bootstrapper.IsDesignMode Then Return 1
-            Return ServiceType_ServiceTypeLK?.ServiceTypeCategory
-        End Get
-    End Property
 
-    Public ReadOnly Property ServiceType_ServiceTypeCategory_Formatted As String
-        Get
-            Dim FormattedValue As String = ""
-            If UserGetFormattedValue("ServiceType_ServiceTypeCategory", FormattedValue) = False Then
-                Dim EnumElements = CoreFunctions.GetEnumList(Of ServiceTypeModel.ServiceTypeCategoryEnum)()
-                FormattedValue = (From x In EnumElements Order By x.Value Where x.Key = ServiceType_ServiceTypeCategory).FirstOrDefault.Value
-            End If
-            Return FormattedValue
-        End Get
-    End Property
 
-    Public ReadOnly Property ServiceType_ServiceTypeCategory_Label As String
-        Get
-            Dim LabelDsc As String = ""
-            If UserGetLabelDsc("ServiceType_ServiceTypeCategory", LabelDsc) = False Then LabelDsc = XperiosLanguage.GetLanguageString("ServiceTypeCategory", "Service Type Category")
-            Return LabelDsc
-        End Get
-    End Property
 
-    Public ReadOnly Property ServiceType_ServiceTypeCategory_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("ServiceType_ServiceTypeCategory")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
 
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    Dim InViewMode = ViewMode
-                    Return True
-            End Select
-        End Get
-    End Property
-
-    <VSEditor("tblServiceType", "ServiceTypeFullDsc", MaxLength:=10000)>
-    Public ReadOnly Property ServiceType_ServiceTypeFullDsc As String
-        Get
-            If Bootstrapper.IsDesignMode Then Return "(ServiceTypeFullDsc Value)"
-            Return ServiceType_ServiceTypeLK?.ServiceTypeFullDsc
-        End Get
-    End Property
 
     Public ReadOnly Property ServiceType_ServiceTypeFullDsc_Label As String
         Get

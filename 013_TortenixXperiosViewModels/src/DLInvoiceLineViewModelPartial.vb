@@ -3,110 +3,19 @@ Imports Tortenix.Core.ViewModels
 Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class DLInvoiceLineViewModel
-    Inherits ContactLedgerViewModel
 
 
 #Region "PupilID_MedicalInformationXML : Properties" 'group_properties
 #Region "PupilID_MedicalInformationXML : Properties : Visibility" 'group_properties_visibility
-    ''' <summary>
-    ''' Every _Visible property in this class follows the same rule. A user-code setting keyed
-    ''' by the field name is read first. NotVisible hides the field and Visible shows it.
-    ''' VisibleWhenPopulated hides the field only in View mode when its value counts as empty.
-    ''' Any other result hides it.
-    ''' </summary>
-    Public ReadOnly Property PupilID_MedicalInformationXML_Visible As Boolean 'export
-        Get
-            Select Case UserCodeCheckVisibility("PupilID_MedicalInformationXML")
-                Case TortenixCoreEnums.CheckVisibilityEnum.NotVisible
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleWhenPopulated
-                    ' The populated check applies only in View mode. In any other mode the
-                    ' field shows even when it is empty.
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
-                        ' In Visual Basic, a Nothing string compares equal to "" with =. A
-                        ' missing pupil and an empty value both hide the field in View mode.
-                        If PupilID_MedicalInformationXML = "" Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-                ' Any result not listed above hides the field, so a new enum value stays
-                ' hidden until it is handled here.
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 #End Region
 #End Region
 
 #Region "PupilID_UPID : Properties" 'group_properties
 #Region "PupilID_UPID : Properties : Value" 'group_properties_value
-    ''' <summary>
-    ''' The property is read-only here. The value always comes from the pupil reached through
-    ''' PupilID_PupilLK, never from the invoice line itself.
-    ''' </summary>
-    <VSEditor("tblPupil", "UPID", MaxLength:=50)>
-    Public ReadOnly Property PupilID_UPID As String 'export
-        Get
-            ' In design mode this returns before PupilID_PupilLK is read. The designer gets
-            ' fixed sample text and never needs a pupil.
-            If Bootstrapper.IsDesignMode() Then
-                ' The sample text is non-empty, so VisibleWhenPopulated shows the field in the
-                ' designer.
-                Return "(UPID Value)"
-            End If
-            ' The null-conditional returns Nothing when PupilID_PupilLK is Nothing, for
-            ' example on a line with no pupil. Callers and the visibility check below must
-            ' handle Nothing.
-            Return PupilID_PupilLK?.UPID
-        End Get
-    End Property
 #End Region
 #Region "PupilID_UPID : Properties : Labels" 'group_properties_labels    
-    Public ReadOnly Property PupilID_UPID_Label As String 'export
-        Get
-            Dim sLabel As String = ""
-            ' A user-code label, when supplied, replaces the translated one. Otherwise the
-            ' language key "UPID" is looked up, with "UPID" as the default text.
-            If Not UserGetLabelDsc("PupilID_UPID", sLabel) Then
-                sLabel = XperiosLanguage.GetLanguageString("UPID", "UPID")
-            End If
-            Return sLabel
-        End Get
-    End Property
 #End Region
 #Region "PupilID_UPID : Properties : Visibility" 'group_properties_visibility
-    Public ReadOnly Property PupilID_UPID_Visible As Boolean 'export
-        Get
-            Select Case UserCodeCheckVisibility("PupilID_UPID")
-                Case TortenixCoreEnums.CheckVisibilityEnum.NotVisible
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleWhenPopulated
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
-                        ' When PupilID_PupilLK is Nothing, PupilID_UPID is Nothing. Nothing =
-                        ' "" is True in Visual Basic, so a line with no pupil hides the field
-                        ' just like an empty UPID does.
-                        If PupilID_UPID = "" Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 #End Region
 #End Region
 
@@ -165,319 +74,56 @@ Partial Public Class DLInvoiceLineViewModel
 
 #Region "PupilID_LookedAfterChild : Properties" 'group_properties
 #Region "PupilID_LookedAfterChild : Properties : Value" 'group_properties_value
-    <VSEditor("tblPupil", "LookedAfterChild")>
-    Public ReadOnly Property PupilID_LookedAfterChild As Boolean 'export
-        Get
-            If Bootstrapper.IsDesignMode() Then
-                ' The design-mode sample is False. It does not affect visibility, because
-                ' VisibleWhenPopulated always shows this field.
-                Return False
-            End If
-            Return PupilID_PupilLK?.LookedAfterChild
-        End Get
-    End Property
 #End Region
 #Region "PupilID_LookedAfterChild : Properties : Labels" 'group_properties_labels    
-    Public ReadOnly Property PupilID_LookedAfterChild_Label As String 'export
-        Get
-            Dim sLabel As String = ""
-            If Not UserGetLabelDsc("PupilID_LookedAfterChild", sLabel) Then
-                ' The language key is "LookedAfterChild", with "Looked After Child" as the
-                ' default text when no translation is found.
-                sLabel = XperiosLanguage.GetLanguageString("LookedAfterChild", "Looked After Child")
-            End If
-            Return sLabel
-        End Get
-    End Property
 #End Region
 #Region "PupilID_LookedAfterChild : Properties : Visibility" 'group_properties_visibility
-    Public ReadOnly Property PupilID_LookedAfterChild_Visible As Boolean 'export
-        Get
-            Select Case UserCodeCheckVisibility("PupilID_LookedAfterChild")
-                Case TortenixCoreEnums.CheckVisibilityEnum.NotVisible
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleWhenPopulated
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
-                        ' Both branches return True, so for this Boolean field
-                        ' VisibleWhenPopulated acts exactly like Visible. A False value is
-                        ' never treated as empty, and the field shows in every view mode.
-                        Return True
-                    Else
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 #End Region
 #End Region
 
 #Region "PupilID_Adult : Properties" 'group_properties
 #Region "PupilID_Adult : Properties : Value" 'group_properties_value
-    <VSEditor("tblPupil", "Adult")>
-    Public ReadOnly Property PupilID_Adult As Boolean 'export
-        Get
-            If Bootstrapper.IsDesignMode() Then
-                Return False
-            End If
-            Return PupilID_PupilLK?.Adult
-        End Get
-    End Property
 #End Region
 #Region "PupilID_Adult : Properties : Labels" 'group_properties_labels    
-    Public ReadOnly Property PupilID_Adult_Label As String 'export
-        Get
-            Dim sLabel As String = ""
-            If Not UserGetLabelDsc("PupilID_Adult", sLabel) Then
-                sLabel = XperiosLanguage.GetLanguageString("Adult", "Adult")
-            End If
-            Return sLabel
-        End Get
-    End Property
 #End Region
 #Region "PupilID_Adult : Properties : Visibility" 'group_properties_visibility
-    Public ReadOnly Property PupilID_Adult_Visible As Boolean 'export
-        Get
-            Select Case UserCodeCheckVisibility("PupilID_Adult")
-                Case TortenixCoreEnums.CheckVisibilityEnum.NotVisible
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleWhenPopulated
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
-                        ' Both branches return True, so VisibleWhenPopulated acts like Visible
-                        ' for this Boolean field. An Adult value of False still shows.
-                        Return True
-                    Else
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 #End Region
 #End Region
 
 #Region "PupilID_DisabilityNote : Properties" 'group_properties
 #Region "PupilID_DisabilityNote : Properties : Value" 'group_properties_value
-    ''' <summary>
-    ''' The note can be long, up to 10000 characters, so screens showing it should allow for
-    ''' wrapping or scrolling.
-    ''' </summary>
-    <VSEditor("tblPupil", "DisabilityNote", MaxLength:=10000)>
-    Public ReadOnly Property PupilID_DisabilityNote As String 'export
-        Get
-            If Bootstrapper.IsDesignMode() Then
-                Return "(DisabilityNote Value)"
-            End If
-            Return PupilID_PupilLK?.DisabilityNote
-        End Get
-    End Property
 #End Region
 #Region "PupilID_DisabilityNote : Properties : Labels" 'group_properties_labels    
-    Public ReadOnly Property PupilID_DisabilityNote_Label As String 'export
-        Get
-            Dim sLabel As String = ""
-            If Not UserGetLabelDsc("PupilID_DisabilityNote", sLabel) Then
-                sLabel = XperiosLanguage.GetLanguageString("DisabilityNote", "Disability Note")
-            End If
-            Return sLabel
-        End Get
-    End Property
 #End Region
 #Region "PupilID_DisabilityNote : Properties : Visibility" 'group_properties_visibility
-    Public ReadOnly Property PupilID_DisabilityNote_Visible As Boolean 'export
-        Get
-            Select Case UserCodeCheckVisibility("PupilID_DisabilityNote")
-                Case TortenixCoreEnums.CheckVisibilityEnum.NotVisible
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleWhenPopulated
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
-                        ' A missing note (Nothing) and an empty note both count as empty in
-                        ' View mode.
-                        If PupilID_DisabilityNote = "" Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 #End Region
 #End Region
 #Region "PupilID_Disability1 : Properties" 'group_properties
 #Region "PupilID_Disability1 : Properties : Value" 'group_properties_value
-    <VSEditor("tblPupil", "Disability1")>
-    Public ReadOnly Property PupilID_Disability1 As Guid? 'export
-        Get
-            If Bootstrapper.IsDesignMode() Then
-                ' Design mode returns a value instead of Nothing, so HasValue is True and the
-                ' VisibleWhenPopulated check shows the field in the designer.
-                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            End If
-            Return PupilID_PupilLK?.Disability1
-        End Get
-    End Property
 #End Region
 #Region "PupilID_Disability1 : Properties : Labels" 'group_properties_labels    
-    Public ReadOnly Property PupilID_Disability1_Label As String 'export
-        Get
-            Dim sLabel As String = ""
-            If Not UserGetLabelDsc("PupilID_Disability1", sLabel) Then
-                ' Each of the eight disability slots has its own language key and user-code
-                ' label key, so slots can be renamed one at a time.
-                sLabel = XperiosLanguage.GetLanguageString("Disability1", "Disability 1")
-            End If
-            Return sLabel
-        End Get
-    End Property
 #End Region
 #Region "PupilID_Disability1 : Properties : Visibility" 'group_properties_visibility
-    Public ReadOnly Property PupilID_Disability1_Visible As Boolean 'export
-        Get
-            Select Case UserCodeCheckVisibility("PupilID_Disability1")
-                Case TortenixCoreEnums.CheckVisibilityEnum.NotVisible
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleWhenPopulated
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
-                        ' Only a missing value (HasValue False) counts as empty. Any Guid that
-                        ' is present keeps the field visible, whether or not it matches a
-                        ' known disability.
-                        If PupilID_Disability1.HasValue = False Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 #End Region
 #End Region
 #Region "PupilID_Disability2 : Properties" 'group_properties
 #Region "PupilID_Disability2 : Properties : Value" 'group_properties_value
-    <VSEditor("tblPupil", "Disability2")>
-    Public ReadOnly Property PupilID_Disability2 As Guid? 'export
-        Get
-            If Bootstrapper.IsDesignMode() Then
-                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            End If
-            Return PupilID_PupilLK?.Disability2
-        End Get
-    End Property
 #End Region
 #Region "PupilID_Disability2 : Properties : Labels" 'group_properties_labels    
-    Public ReadOnly Property PupilID_Disability2_Label As String 'export
-        Get
-            Dim sLabel As String = ""
-            If Not UserGetLabelDsc("PupilID_Disability2", sLabel) Then
-                sLabel = XperiosLanguage.GetLanguageString("Disability2", "Disability 2")
-            End If
-            Return sLabel
-        End Get
-    End Property
 #End Region
 #Region "PupilID_Disability2 : Properties : Visibility" 'group_properties_visibility
-    Public ReadOnly Property PupilID_Disability2_Visible As Boolean 'export
-        Get
-            Select Case UserCodeCheckVisibility("PupilID_Disability2")
-                Case TortenixCoreEnums.CheckVisibilityEnum.NotVisible
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleWhenPopulated
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
-                        If PupilID_Disability2.HasValue = False Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 #End Region
 #End Region
 #Region "PupilID_Disability3 : Properties" 'group_properties
 #Region "PupilID_Disability3 : Properties : Value" 'group_properties_value
-    <VSEditor("tblPupil", "Disability3")>
-    Public ReadOnly Property PupilID_Disability3 As Guid? 'export
-        Get
-            If Bootstrapper.IsDesignMode() Then
-                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            End If
-            Return PupilID_PupilLK?.Disability3
-        End Get
-    End Property
 #End Region
 #Region "PupilID_Disability3 : Properties : Labels" 'group_properties_labels    
-    Public ReadOnly Property PupilID_Disability3_Label As String 'export
-        Get
-            Dim sLabel As String = ""
-            If Not UserGetLabelDsc("PupilID_Disability3", sLabel) Then
-                sLabel = XperiosLanguage.GetLanguageString("Disability3", "Disability 3")
-            End If
-            Return sLabel
-        End Get
-    End Property
 #End Region
 #Region "PupilID_Disability3 : Properties : Visibility" 'group_properties_visibility
-    Public ReadOnly Property PupilID_Disability3_Visible As Boolean 'export
-        Get
-            Select Case UserCodeCheckVisibility("PupilID_Disability3")
-                Case TortenixCoreEnums.CheckVisibilityEnum.NotVisible
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleWhenPopulated
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
-                        If PupilID_Disability3.HasValue = False Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 #End Region
 #End Region
 #Region "PupilID_Disability4 : Properties" 'group_properties
 #Region "PupilID_Disability4 : Properties : Value" 'group_properties_value
-    <VSEditor("tblPupil", "Disability4")>
-    Public ReadOnly Property PupilID_Disability4 As Guid? 'export
-        Get
-            If Bootstrapper.IsDesignMode() Then
-                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            End If
-            Return PupilID_PupilLK?.Disability4
-        End Get
-    End Property
 #End Region
 #Region "PupilID_Disability4 : Properties : Labels" 'group_properties_labels    
     Public ReadOnly Property PupilID_Disability4_Label As String 'export

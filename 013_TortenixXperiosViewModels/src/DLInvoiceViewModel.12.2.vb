@@ -8,47 +8,6 @@ Partial Public Class DLInvoiceViewModel
     Inherits ContactLedgerViewModel
 
 
-    Public Overloads Async Function LoadPaymentScheduleAsync() As Task(Of ServerReplyContext)
-        If Not Me.PaymentScheduleLoaded Then
-            ' Skips the server lookup when the schedule is already in the collection.
-            If PaymentSchedule IsNot Nothing AndAlso Not PaymentScheduleViewModelCollection.VmList.Any(Function(x) x.ID = PaymentSchedule) Then
-
-                Dim CardSchedulReply As ServerObjectReplyContext(Of PaymentScheduleViewModel) = Await PaymentScheduleViewModelCollection.GetLookupItemAsync(PaymentSchedule)
-                If Not CardSchedulReply.Success Then
-                    DisplayErrorMessage("LoadAsync Card Schedule", CardSchedulReply.ErrorContext)
-                    Return CardSchedulReply
-                End If
-
-                Dim PaymentScheduleLinesLoadReply As ServerReplyContext = Await LoadPaymentScheduleLinesAsync(Me.RelatedPaymentSchedule)
-
-                ' Set only on this path; with no schedule, or one already in the collection, the
-                ' check runs again on every call.
-                Me.PaymentScheduleLoaded = True
-            End If
-        End If
-
-        Return New ServerReplyContext
-    End Function
-    Public Overloads Async Function LoadPaymentScheduleLinesAsync() As Task(Of ServerReplyContext)
-        Dim Reply As ServerReplyContext
-
-
-        If Me.PaymentScheduleLineViewModelCollection Is Nothing Then
-            Reply = Await LoadLookupPaymentScheduleLinesAsync()
-
-            If Not Reply.Success Then
-                DisplayErrorMessage("LoadAsync Card Schedule Lines", Reply.ErrorContext)
-                Return Reply.ToServerReplyContext
-            End If
-
-
-            RaisePropertyChanged(NameOf(PaymentScheduleLineViewModelCollection))
-
-        End If
-
-
-        Return New ServerReplyContext
-    End Function
     Public Overloads Async Function LoadCardTransactionSchedulesAsync() As Task(Of ServerReplyContext)
         If Not Me.CardTransactionsLoaded Then
 

@@ -11,7 +11,7 @@ Imports System.Threading
 ''' visibility rule and, for dates, a formatted string. Labels, visibility and formatted text
 ''' can each be overridden per user by the field's key string.
 ''' </summary>
-Public Class DLInvoiceViewModel
+Public Partial Class DLInvoiceViewModel
     Inherits ContactLedgerViewModel
 
 #Region "New Partial Methods for Generated Code"

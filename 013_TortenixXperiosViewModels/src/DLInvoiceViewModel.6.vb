@@ -8,7 +8,7 @@ Imports Tortenix.Xperios.Models
 ''' _Formatted. Labels and formatted values try the user rule first and fall back to built-in
 ''' text. Every property here is ReadOnly, so nothing in this class writes back to the record.
 ''' </summary>
-Public Class DLInvoiceViewModel
+Public Partial Class DLInvoiceViewModel
     Inherits ContactLedgerViewModel
 
 #Region "Custom Property Code"

@@ -4,7 +4,7 @@ Imports Tortenix.Xperios.Core
 ''' Screen model for a debtor's invoice. Most fields come as a set of properties: the value, a
 ''' translated label, and a visibility flag. Some also have formatted text for a stored code.
 ''' </summary>
-Public Class DLInvoiceViewModel
+Public Partial Class DLInvoiceViewModel
     Inherits ContactLedgerViewModel
 
 #Region "Debtor - Mobile1"

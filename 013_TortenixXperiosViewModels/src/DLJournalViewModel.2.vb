@@ -760,15 +760,6 @@ Partial Public Class DLJournalViewModel
 	End Sub
 
 
-	''' <summary>
-	''' Attached items are refused, because their data comes from the parent list. An item already
-	''' ready for saving counts as loaded and is not fetched again.
-	''' </summary>
-	Public Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
-		If Attached Then Return New ServerReplyContext() With {.Successful = False, .ErrorMessage = "[EnsureItemLoadedAsync] is not valid for Attached items ('Parent' list is used instead)"}
-		If MyBase.IsItemReadyForSaving = True Then Return New ServerReplyContext() With {.Successful = True, .ErrorMessage = Nothing} 'Item already loaded and ready for saving
-		Return Await GetItemAsync()
-	End Function
 
 
 	Public Overrides Async Function GetItemAsync(Optional ByVal IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)

@@ -26,13 +26,6 @@ Partial Public Class DLJournalViewModel
         Return Await EnsureItemLoadedAsync()
     End Function
 
-    Public Overrides Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
-        ' An item that is already loaded is never fetched again. Otherwise ID 0 is requested.
-        If ItemModel IsNot Nothing Then
-            Return New ServerReplyContext()
-        End If
-        Return Await GetItemAsync(0)
-    End Function
 
     Public Async Function ReloadItemAsync(replyContext As ServerReplyContext) As Task(Of ServerReplyContext)
         Return Await GetItemAsync(TransID, replyContext)

@@ -10,7 +10,7 @@ Imports System.ComponentModel
 ''' Represents a single DLJournal model.
 ''' </summary>
 ''' <remarks>Implements the RowView logic</remarks>
-Public Class DLJournalViewModel
+Public Partial Class DLJournalViewModel
   Inherits ContactLedgerViewModel
 
 
@@ -72,21 +72,7 @@ Public Class DLJournalViewModel
     Return result.ToServerReplyContext
   End Function
 
-  ''' <summary>
-  ''' Ensures the debtor lookup is loaded.
-  ''' </summary>
-  ''' <returns></returns>
-  Protected Overrides Async Function EnsureDebtor_DebtorLKLoadedAsync() As Task
-    Await MyBase.EnsureDebtor_DebtorLKLoadedAsync()
-  End Function
 
-  ''' <summary>
-  ''' Ensures the invoice transaction lookup is loaded.
-  ''' </summary>
-  ''' <returns></returns>
-  Protected Overrides Async Function EnsureInvoiceTransID_DLInvoiceLKLoadedAsync() As Task
-    Await MyBase.EnsureInvoiceTransID_DLInvoiceLKLoadedAsync()
-  End Function
 #End Region
 
 End Class

@@ -6,7 +6,7 @@ Imports Tortenix.Xperios.Models
 
 #End Region
 
-Public Class DLJournalViewModel
+Public Partial Class DLJournalViewModel
     Inherits ContactLedgerViewModel
 
 #Region " InvoiceTransID_CreatedBy "
@@ -162,13 +162,6 @@ Public Class DLJournalViewModel
 
 #Region " Lookups "
 
-    Public Overrides Async Function LoadLookupsAsync() As Task(Of Boolean)
-        Await MyBase.LoadLookupsAsync()
-        ' The flag is set only after the base lookups have finished, and the method always
-        ' reports True.
-        LookupsLoaded = True
-        Return True
-    End Function
 
 #End Region
 

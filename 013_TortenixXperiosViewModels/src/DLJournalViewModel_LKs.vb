@@ -6,14 +6,6 @@ Imports Zendevio.ViewModels
 Partial Public Class DLJournalViewModel
 
     Private m_Debtor_DebtorLK As LKDebtorViewModel
-    Public Property Debtor_DebtorLK As LKDebtorViewModel
-        Get
-            Return m_Debtor_DebtorLK
-        End Get
-        Set
-            m_Debtor_DebtorLK = Value
-        End Set
-    End Property
 
     Public Async Function LoadDebtor_DebtorLKAsync() As Task
         ' The cached lookup is reused while its ID matches Debtor. Changing Debtor makes the
@@ -34,14 +26,6 @@ Partial Public Class DLJournalViewModel
     End Function
 
     Private m_InvoiceTransID_DLInvoiceLK As LKDLInvoiceViewModel
-    Public Property InvoiceTransID_DLInvoiceLK As LKDLInvoiceViewModel
-        Get
-            Return m_InvoiceTransID_DLInvoiceLK
-        End Get
-        Set
-            m_InvoiceTransID_DLInvoiceLK = Value
-        End Set
-    End Property
 
     Public Async Function LoadInvoiceTransID_DLInvoiceLKAsync() As Task
         ' Cached while the ID matches InvoiceTransID. A failed fetch keeps the earlier invoice

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class DLReceiptViewModel
-    Inherits ContactLedgerViewModel
 
     Public Async Function UpdateLKDataAsync(DLReceiptProxy As DLReceiptProxy) As Task
         ' This copies into the existing lookup model instead of replacing the reference. It relies

@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class DLReceiptViewModel
-    Inherits ContactLedgerViewModel
 
     Public ReadOnly Property CardTransaction_AuthorisationCode_Visible As Boolean
         Get

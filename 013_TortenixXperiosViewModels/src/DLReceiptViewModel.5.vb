@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public Class DLReceiptViewModel
-    Inherits Tortenix.Xperios.ViewModels.ContactLedgerViewModel
 
 
     ''' <summary>

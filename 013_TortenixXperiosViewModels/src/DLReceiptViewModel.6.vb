@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Language
 Imports Tortenix.Xperios.Models
 
 Partial Public Class DLReceiptViewModel
-    Inherits ContactLedgerViewModel
 
 #Region "Properties"
 

@@ -3,17 +3,7 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class DLReceiptViewModel
-    Inherits ContactLedgerViewModel
 
-    ''' <summary>
-    ''' Delegates to the base load only while no item is held; once ItemModel is set, it returns
-    ''' a default reply without reloading.
-    ''' </summary>
-    Public Overloads Async Function GetItemAsync(id As Integer) As Task(Of ServerReplyContext)
-        If ItemModel Is Nothing Then Return Await MyBase.GetItemAsync(0)
-
-        Return New ServerReplyContext
-    End Function
 
     Public Overloads Async Function UpdateRequiredAsync() As Task(Of ServerReplyContext)
         IncludeDependantsMask = DependantsMaskEnum.INCLUDE_LKDATA
@@ -84,11 +74,6 @@ Partial Public Class DLReceiptViewModel
         Return replyCtx
     End Function
 
-    Public Overloads Async Function LoadLookupsAsync() As Task(Of Boolean)
-        Await LoadLookupDataAsync()
-        Me.LookupsLoaded = True
-        Return True
-    End Function
 
     Public Async Function EnsureLoadedAsync() As Task(Of ServerReplyContext)
         Return Await EnsureItemLoadedAsync()

@@ -7,7 +7,6 @@ Imports Tortenix.Xperios.Shared.ViewModels
 Imports Tortenix.Xperios.Models.DLReceiptModel
 
 Partial Public Class DLReceiptViewModel
-    Inherits ContactLedgerViewModel
     Public ReadOnly Property ReceiptTypeEnums As IEnumerable(Of KeyValuePair(Of ReceiptTypeEnum, String))
         Get
             ' Sorted by display text rather than by enum value, so the list order follows the

@@ -727,23 +727,6 @@ Partial Public Class DLRefundViewModel
             Return cFormatted
         End Get
     End Property
-    ''' <summary>
-    ''' TransDate is read-only here and resolves in the same order as the editable fields, returning
-    ''' the default Date when nothing is attached.
-    ''' </summary>
-    Public Overrides ReadOnly Property TransDate As Date
-        Get
-            If IsDesignMode Then
-                Return CDate("01-Jan-2000")
-            ElseIf ItemModel IsNot Nothing Then
-                Return ItemModel.TransDate
-            ElseIf LKDLRefundViewModel IsNot Nothing Then
-                Return GetValue(Of Date)("TransDate")
-            End If
-            Return New Date
-
-        End Get
-    End Property
 
 End Class
 #End Region

@@ -362,24 +362,6 @@ Partial Public Class DLRefundViewModel
         InitialiseViewModel()
     End Sub
 
-    ''' <summary>
-    ''' Tests to see if the ItemModel has been loaded from the DB. If not attempts to load it.
-    ''' </summary>
-    ''' <returns>replycontext returned by GetItem</returns>
-    ''' <remarks>should only be called immediatly before attempting to save an item</remarks>
-    Public Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
-        ' New items and missing items both go through GetItemAsync. An existing loaded item
-        ' returns an empty reply without reloading.
-        If ItemModel IsNot Nothing Then
-            If ItemModel.IsNew Then
-                Return Await GetItemAsync()
-            Else 'existing record already loaded, no need to reload
-                Return New ServerReplyContext
-            End If
-        Else 'record not loaded
-            Return Await GetItemAsync()
-        End If
-    End Function
 
     Public Overrides Async Function GetItemAsync(Optional ByVal IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
         Dim ServerReplyContext As New ServerReplyContext
@@ -445,12 +427,6 @@ Partial Public Class DLRefundViewModel
         Return Await LoadLinkedTablesAsync()
     End Function
     ''' <summary>
-    ''' There are no linked tables for this record, so this always reports success.
-    ''' </summary>
-    Protected Overrides Async Function LoadLinkedTablesAsync() As Task(Of ServerReplyContext)
-        Return New ServerReplyContext(ServerReply.Success)
-    End Function
-    ''' <summary>
     ''' Needs a loaded ItemModel; the model creates the line and this wraps it in an attached line
     ''' view model.
     ''' </summary>
@@ -493,12 +469,6 @@ Partial Public Class DLRefundViewModel
         LKDLRefundViewModel.LKDLRefundModel = New LKDLRefundModel
         LKViewModel = LKDLRefundViewModel
     End Sub
-    Public Overrides Async Function LoadLookupsAsync() As Task(Of Boolean)
-        Return True
-    End Function
-    Public Async Function EnsureDebtor_DebtorLKLoadedAsync() As Task
-        Dim DebtorLKViewModel As LKDebtorViewModel = Debtor_DebtorLK
-    End Function
     ''' <summary>
     ''' The setter writes Debtor only when the ID differs, so reselecting the same debtor never
     ''' marks the record modified. Assigning Nothing clears the cache but leaves Debtor unchanged.
@@ -525,25 +495,6 @@ Partial Public Class DLRefundViewModel
                          End Function)
             End If
             Return m_Debtor_DebtorLK
-        End Get
-    End Property
-    ''' <summary>
-    ''' Name to be used on all correspondance and reports
-    ''' </summary>
-    Public ReadOnly Property Debtor_DisplayName As String
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return "(DisplayName)"
-            Else
-                ' All Debtor_ values come through Debtor_DebtorLK, so they are Nothing until that
-                ' lookup is present.
-                Dim LKViewModel = Debtor_DebtorLK
-                If LKViewModel Is Nothing Then
-                    Return Nothing
-                Else
-                    Return LKViewModel.DisplayName
-                End If
-            End If
         End Get
     End Property
 

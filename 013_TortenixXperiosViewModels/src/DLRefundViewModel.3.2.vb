@@ -7,7 +7,7 @@ Imports Tortenix.Xperios.Shared.ViewModels
 ''' Debtor_DebtorLK, _Formatted text, a _Label and a _Visible flag. In every group a user setting is
 ''' checked before the built-in behaviour.
 ''' </summary>
-Public Class DLRefundViewModel
+Public Partial Class DLRefundViewModel
     Inherits ContactLedgerViewModel
 
 

@@ -99,12 +99,6 @@ Partial Public Class DLRefundViewModel
   End Function
 
   Private m_Debtor_DebtorLK As LKDebtorViewModel
-  Public ReadOnly Property Debtor_DebtorLK As LKDebtorViewModel
-    Get
-      'Object created in the constructor
-      Return Me.m_Debtor_DebtorLK
-    End Get
-  End Property
 
   Public ReadOnly Property Debtor_DisplayName As String
     Get
@@ -117,12 +111,6 @@ Partial Public Class DLRefundViewModel
     End Get
   End Property
 
-  Public Overrides Async Function LoadLookupsAsync() As Task(Of Boolean)
-    Await MyBase.LoadLookupsAsync()
-
-    Me.LookupsLoaded = True
-    Return True
-  End Function
 
   Public Overrides Async Function UpdateLookupsAsync() As Task
     'Update the lookups
@@ -152,17 +140,6 @@ Partial Public Class DLRefundViewModel
 
 #Region "Child Records"
   Private m_DLRefundLineViewModelCollection As DLRefundLineViewModelCollection
-  Public ReadOnly Property DLRefundLineViewModelCollection As DLRefundLineViewModelCollection
-    Get
-      ' The collection is created on first access, using the parents set at that time.
-      If m_DLRefundLineViewModelCollection Is Nothing Then
-        m_DLRefundLineViewModelCollection = New DLRefundLineViewModelCollection(Me.rLedgerParent, Me.rParent)
-      End If
-
-      Return m_DLRefundLineViewModelCollection
-    End Get
-
-  End Property
 
 #End Region
 

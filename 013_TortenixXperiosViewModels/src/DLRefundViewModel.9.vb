@@ -232,55 +232,6 @@ Partial Public Class DLRefundViewModel : Inherits ContactLedgerViewModel
 
 #Region "Bank refund processing"
 
-    Private Async Function SendRefundIssuedEmailAsync(pvInvoiceTransID As Guid, pvRefundValue As Decimal, pvCardNo As String) As Task(Of ServerReplyContext)
-
-        Dim vrReplyContext As New ServerReplyContext
-
-        Dim vrEnquiryTelNo = XperiosViewModel.CurrentConfiguration.EnquiryTelNo
-        ' A blank configured sender falls back to the current user's own email.
-        Dim vrFromEmail = If(XperiosViewModel.CurrentConfiguration.FromEmail = "", CType(XperiosViewModel.CurrentUser, ContactBaseModel).ContactModel.Email, XperiosViewModel.CurrentConfiguration.FromEmail)
-        Dim vrReplyEmail = XperiosViewModel.CurrentConfiguration.ReplyEmail
-
-        Dim vrContactActivityViewModelCollection As New ContactActivityViewModelCollection
-
-        ' The debtor lookup must be loaded before the Debtor_ fields below are read.
-        Await EnsureDebtor_DebtorLKLoadedAsync()
-
-        Dim vrDebtorEmail As String = Debtor_Email
-        Dim vrDebtorFirstName As String = Debtor_FirstName
-
-        ' A first name under two characters is replaced, so "J" becomes title and surname.
-        If vrDebtorFirstName.Length < 2 Then
-            vrDebtorFirstName = Debtor_Title & " " & Debtor_LastName
-        End If
-
-        ' A debtor with no email gets no notice, and the reply stays successful.
-        If vrDebtorEmail <> "" Then
-            Dim vrSubject As String = "Refund issued for fees at " & XperiosViewModel.CurrentConfiguration.BusinessName
-            ' The template parameters are positional and separated by "|". The amount uses the
-            ' current culture's currency format.
-            Dim vrParameters As String = $"{vrDebtorFirstName}|{String.Format("{0:c}", pvRefundValue)}|{pvCardNo}|{WebPortal.WebPortalAddress(Global.Tortenix.Xperios.Shared.DataProxy.ProxyHelper.LiveOrTest(), XperiosViewModel.CurrentCustomer.CustomerPrefix)}|{XperiosViewModel.CurrentConfiguration.BusinessName}|{vrEnquiryTelNo}|{vrReplyEmail}"
-
-            Dim vrSendEmailReply = Await vrContactActivityViewModelCollection.AddContactActivityViewModelAsync(
-                XperiosViewModel.CurrentUser.UserID,
-                vrFromEmail,
-                vrDebtorEmail,
-                vrSubject,
-                MessageContentTemplateModel.MessageContentTypeEnum.NotificationPayments_DLRefundAction,
-                Debtor,
-                Nothing,
-                Nothing,
-                vrParameters,
-                ActivityTypeCRMModel.ActivityTypes.AutomatedDebtorLedgerRefund,
-                pvInvoiceTransID,
-                Nothing,
-                Nothing
-                )
-        End If
-
-    vw_exit:
-        Return vrReplyContext
-    End Function
 #End Region
 
 End Class

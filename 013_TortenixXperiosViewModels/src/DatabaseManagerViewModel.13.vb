@@ -32,6 +32,9 @@ Partial Public Class DatabaseManagerViewModel
         RegisterTeachers
         RegisterServiceType
         RegisterLanguage
+        Tortenix_Single_Database
+        Tortenix_Multi_Database
+        Sync
     End Enum
 
     Public Shared Async Function SaveUserAccountAsync(UserAccountModel As UserAccountModel) As Task(Of ServerReplyContext)

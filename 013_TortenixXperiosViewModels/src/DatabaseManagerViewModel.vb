@@ -64,12 +64,6 @@ Partial Public Class DatabaseManagerViewModel
         End Get
     End Property
 
-    Public Enum DisplayModeEnum As Integer
-        Tortenix_Single_Database
-        Tortenix_Multi_Database
-        RegisterSchools
-        Sync
-    End Enum
 
     Public Property DisplayMode As DisplayModeEnum
         Get

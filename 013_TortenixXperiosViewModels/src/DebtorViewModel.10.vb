@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Models
 
 Partial Public Class DebtorViewModel
-  Inherits RecordCardBaseViewModel(Of DebtorModel)
   Implements IContactTypeViewModel
   Implements IPupilActivityParentViewModel
   Implements IActivityClientViewModel

@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public Class DebtorViewModel
-    Inherits RecordCardBaseViewModel(Of Models.DebtorModel)
     Implements IContactTypeViewModel, IPupilActivityParentViewModel, IActivityClientViewModel
 
     Public ReadOnly Property DDSubmittedDate_Visible As Boolean

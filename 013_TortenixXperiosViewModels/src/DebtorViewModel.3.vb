@@ -2,7 +2,6 @@ Imports System.Threading
 Imports Tortenix.Xperios.Core
 
 Partial Public Class DebtorViewModel
-    Inherits RecordCardBaseViewModel(Of Models.DebtorModel)
     Implements IContactTypeViewModel
     Implements IPupilActivityParentViewModel
     Implements IActivityClientViewModel

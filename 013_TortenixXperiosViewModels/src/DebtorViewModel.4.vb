@@ -7,7 +7,6 @@ Imports Tortenix.Xperios.Core.CoreFunctions
 Imports Tortenix.Xperios.Core.ObjectControlEnums
 
 Partial Public Class DebtorViewModel
-    Inherits RecordCardBaseViewModel(Of DebtorModel)
     Implements IPupilActivityParentViewModel
     Implements IContactTypeViewModel
     Implements IActivityClientViewModel

@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class DebtorViewModel
-    Inherits RecordCardBaseViewModel(Of DebtorModel)
     Implements IContactTypeViewModel
     Implements IPupilActivityParentViewModel
     Implements IActivityClientViewModel

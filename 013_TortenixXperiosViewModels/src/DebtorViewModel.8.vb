@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.Dataproxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class DebtorViewModel
-    Inherits RecordCardBaseViewModel(Of DebtorModel)
 
 
     Implements IContactTypeViewModel

@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.Client
 Imports Tortenix.Xperios.Core
 
 Partial Public Class DebtorViewModel
-    Inherits RecordCardBaseViewModel(Of DebtorModel)
     Implements IContactTypeViewModel
     Implements IPupilActivityParentViewModel
     Implements IActivityClientViewModel

@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Client.Interfaces
 
 Partial Public Class DepositViewModel
-    Inherits ListModifyItemBaseViewModel
 
 
 #Region "CardTransaction LinkLevel1"

@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public Class DepositViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' Each debtor field is exposed as up to four members: the raw value, a _Formatted text, a

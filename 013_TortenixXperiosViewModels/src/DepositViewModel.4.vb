@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 Partial Public Class DepositViewModel
-    Inherits ViewModel.ListModifyItemBaseViewModel
 
 #Region "Class: Customizable Variables 5a"
 
@@ -17,11 +16,6 @@ Partial Public Class DepositViewModel
 
 #Region "Class: Properties 0a"
 
-    ''' <summary>
-    ''' Unlike the other debtor fields, this is an auto-implemented read-only property, so only
-    ''' a constructor can assign it. It does not read from Debtor_DebtorLK.
-    ''' </summary>
-    Public ReadOnly Property Debtor_County As String
 
     ''' <summary>
     ''' The County Label

@@ -8,7 +8,6 @@ Imports Tortenix.Xperios.Models
 Imports SkiaSharp
 
 Partial Public Class DepositViewModel
-    Inherits Tortenix.Xperios.ViewModels.ListModifyItemBaseViewModel
 
     Private Async Function LoadDebtorLookupAsync() As Task
         ' Awaited so the returned task completes, or faults, only when the Debtor_DebtorLK

@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class DepositViewModel
-        Inherits ListModifyItemBaseViewModel
 
         Private m_RefundCardTransaction_CardTransactionLK As LKCardTransactionViewModel
         Private m_CardTransaction_CardTransactionLK As LKCardTransactionViewModel

@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public Class DepositViewModel
-    Inherits ListModifyItemBaseViewModel
 
     Public ReadOnly Property CardTransaction_ParentCardTransaction_Visible As Boolean
         Get

@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Core.Collections
 Imports Tortenix.Xperios.DataProxy.BusinessObjects
 Imports System.Threading
 Partial Public Class DiaryViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' Each field on this view model comes as a group of read-only properties: the value read

@@ -5,7 +5,6 @@ Imports System.Threading
 
 
 Partial Public Class DiaryViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "ConsultationEventBooking Properties"
 

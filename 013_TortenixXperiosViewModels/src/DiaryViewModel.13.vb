@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.ViewModels.Commands
 Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.DataProxy
 Partial Public Class DiaryViewModel
-    Inherits ListModifyItemBaseViewModel
 #Region " DiaryID "
     ''' <summary>
     ''' These read-only properties mirror columns of the diary record linked through

@@ -7,7 +7,6 @@ Imports Tortenix.Xperios.Models.OrganisationalHierarchy.Presentation
 Imports Tortenix.Xperios.Models.TeacherUtilisation.LK
 
 Partial Public Class DiaryViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region " Declarations "
 

@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Core
 
 Partial Public Class DiaryViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "Event Delegate"
 

@@ -6,7 +6,7 @@ Imports System.Reflection.Emit
 Imports Tortenix.Xperios.DataModel
 Imports Tortenix.Xperios.DataProxy
 
-Partial Public Class DiaryViewModel : Inherits ListModifyItemBaseViewModel
+Partial Public Class DiaryViewModel
 
     <VSEditor("tblContact", "FirstName", MaxLength:=30)>
     Public ReadOnly Property EventDelegate_FirstName As String

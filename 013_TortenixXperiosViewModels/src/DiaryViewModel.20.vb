@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Models.HTTPResponseResults
 Imports Tortenix.Xperios.Models
 
 Partial Public Class DiaryViewModel
-    Inherits ListModifyItemBaseViewModel
 
 
 #Region "Fields GroupMemberID"

@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public Class DiaryViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' The string passed to UserCodeCheckVisibility is a literal copy of the property name.

@@ -7,7 +7,6 @@ Imports VelneNor.SDK.Models
 Partial Public Class DiaryViewModel
 
 
-    Inherits ListModifyItemBaseViewModel
 
 
 #Region "Teacher"

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Core.Extensions
 Imports Tortenix.Xperios.Core.Modules
 
 Partial Public Class DiaryViewModel
-   Inherits ListModifyItemBaseViewModel
 
 
    Public Sub New()

@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Core.CoreFunctions
 Imports Tortenix.Xperios.Core.DataEnums
 Imports Tortenix.Xperios.Models
 Partial Public Class DiaryViewModel
-    Inherits ListModifyItemBaseViewModel
 
 
 #Region "Constructors - Destructors"

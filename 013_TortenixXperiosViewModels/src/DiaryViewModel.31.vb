@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Core.DataEnums
 Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Core.TortenixCoreEnums
 Partial Public Class DiaryViewModel
-    Inherits ListModifyItemBaseViewModel
 
     'This prevents the TeacherPayClaim Collection from Loading Repeatedly
 

@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.ViewModels.ViewModels
 Imports SkiaSharp
 
 Partial Public Class DiaryViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "Lookups"
 

@@ -11,7 +11,6 @@ Imports Tortenix.Xperios.ViewModels.Providers
 
 
 Partial Public Class DiaryViewModel
-    Inherits ListModifyItemBaseViewModel
 
     Public Async Function RemoveTeacherAsync(TeacherDiaryViewModel As Tortenix.Xperios.ViewModels.DiaryViewModel) As Task
 

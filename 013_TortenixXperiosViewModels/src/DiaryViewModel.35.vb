@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class DiaryViewModel
-	Inherits ListModifyItemBaseViewModel
 
 	''' <summary>
 	''' Loads every lookup list at most once per instance. Later calls skip the loading but

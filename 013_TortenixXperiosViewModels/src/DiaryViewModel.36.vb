@@ -1,5 +1,4 @@
 Partial Public Class DiaryViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' Each Load...LookupAsync method only awaits its Ensure call. A failed load therefore

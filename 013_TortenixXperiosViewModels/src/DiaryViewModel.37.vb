@@ -7,7 +7,6 @@ Imports Tortenix.Xperios.Models
 Imports VelneNor.SDKCore
 
 Partial Public Class DiaryViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' Resolves the owner name by entry type: Owner is read as a tuition applicant, group member or

@@ -6,7 +6,6 @@ Imports System.Collections.ObjectModel
 Imports System.ComponentModel
 
 Partial Public Class DiaryViewModel
-    Inherits ListModifyItemBaseViewModel
 
     Public Enum DiaryTypeEnum
         Plain = 0

@@ -6,7 +6,6 @@ Imports System.Threading
 Imports Tortenix.Xperios.Core.TortenixCoreEnums
 
 Partial Public Class DiaryViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "Properites/Values"
 #Region "SchoolID"

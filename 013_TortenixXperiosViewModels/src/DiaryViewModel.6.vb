@@ -7,7 +7,6 @@ Imports Tortenix.Xperios.Models
 Imports SkiaSharp
 
 Partial Public Class DiaryViewModel
-  Inherits ListModifyItemBaseViewModel
 
   Private m_OwnerName As String = ""
 

@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class DiaryViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' The year's first session field is shown unless user code hides it, or View mode finds no

@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Core.Messages
 Imports System.ComponentModel
 
 Partial Public Class DiaryViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' No Add-mode empty check applies here. Unless user code hides it, this flag is always

@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports System.Threading
 
 Partial Public Class DiaryViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "Diary Data Class Properties"
 

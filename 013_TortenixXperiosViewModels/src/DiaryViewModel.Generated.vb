@@ -4,7 +4,6 @@ Option Strict On
 Imports Tortenix.Xperios.Core
 
 Partial Public Class DiaryViewModel
-  Inherits ListModifyItemBaseViewModel
 
 #Region "TuitionApplicant"
 

@@ -5,14 +5,10 @@ Imports Tortenix.Xperios.Models
 Partial Public Class DiaryViewModelCollection
     Inherits ListBaseViewModelCollection(Of DiaryViewModel)
 
-    Public Property TaskResultLK As List(Of LKTaskResultViewModel)
-    Public Property TeacherLK As List(Of LKTeacherViewModel)
-    Public Property TeacherContractLK As List(Of LKTeacherContractViewModel)
 
 
 #Region "Edit"
 
-    Public Property EditDiaryInfoViewModel As EditDiaryInfoViewModel
 
     Public Async Function EditDiaryEntryAsync() As Task
 

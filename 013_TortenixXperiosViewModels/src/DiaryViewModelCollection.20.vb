@@ -37,9 +37,5 @@ Partial Public Class DiaryViewModelCollection
 
 #End Region
 
-    Public Enum DisplayModeEnum
-        View
-        PupilEdit
-    End Enum
 
 End Class

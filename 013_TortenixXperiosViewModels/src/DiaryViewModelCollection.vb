@@ -773,6 +773,7 @@ Partial Public Class DiaryViewModelCollection
         View = 0
         Edit = 1
         Add = 2
+        PupilEdit = 3
     End Enum
 
     ''' <summary>

@@ -5,7 +5,6 @@ Imports System.Threading
 Imports VelneNor.SDK
 
 Partial Public Class DiaryViewModel
-    Inherits ListModifyItemBaseViewModel
 
 
     ''' <summary>

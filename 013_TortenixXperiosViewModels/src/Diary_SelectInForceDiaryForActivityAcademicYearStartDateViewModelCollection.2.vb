@@ -9,7 +9,7 @@ Imports Tortenix.Xperios.ClientServices
 ''' <summary>
 ''' A Diary_SelectInForceDiaryForActivityAcademicYearStartDate ViewModel Collection
 ''' </summary>
-Partial Public Class Diary_SelectInForceDiaryForActivityAcademicYearStartDateViewModelCollection : Inherits ListCollectionViewModel(Of String)
+Partial Public Class Diary_SelectInForceDiaryForActivityAcademicYearStartDateViewModelCollection
 
   ''' <summary>
   ''' Returns an empty collection. The sample item built here is not added to it.
@@ -23,12 +23,4 @@ Partial Public Class Diary_SelectInForceDiaryForActivityAcademicYearStartDateVie
     End Get
   End Property
 
-  ''' <summary>
-  ''' Uses the same ItemTypeDsc as its items.
-  ''' </summary>
-  Public Sub New()
-    MyBase.New()
-    'Sets the Description of the ItemViewModel
-    ItemTypeDsc = "Diary_SelectInForceDiaryForActivityAcademicYearStartDates"
-  End Sub
 End Class

@@ -7,7 +7,7 @@ Imports Tortenix.Xperios.Models
 ''' Holds one view model per in-force diary entry returned for an activity plan, academic year and
 ''' date, and rebuilds the list on each successful load.
 ''' </summary>
-Public Class Diary_SelectInForceDiaryForActivityAcademicYearStartDateViewModelCollection
+Public Partial Class Diary_SelectInForceDiaryForActivityAcademicYearStartDateViewModelCollection
     Inherits ListBaseViewModelCollection(Of Diary_SelectInForceDiaryForActivityAcademicYearStartDateViewModel)
 
 #Region "Constructors"

@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Models
 
 Partial Public Class DiscountCodeViewModel
-    Inherits Tortenix.Xperios.ViewModels.RecordCardBaseViewModel(Of Tortenix.Xperios.Models.DiscountCodeModel)
 
 
     ''' <summary>

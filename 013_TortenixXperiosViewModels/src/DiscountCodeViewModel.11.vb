@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class DiscountCodeViewModel
-    Inherits RecordCardBaseViewModel(Of DiscountCodeModel)
 
 #Region "User Functions"
 

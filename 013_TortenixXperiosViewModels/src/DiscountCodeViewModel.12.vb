@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Models
 
 
 Partial Public Class DiscountCodeViewModel
-    Inherits RecordCardBaseViewModel(Of DiscountCodeModel)
 
 
     ''' <summary>

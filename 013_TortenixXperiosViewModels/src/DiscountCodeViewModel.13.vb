@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Core.XperiosConstants
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class DiscountCodeViewModel
-    Inherits RecordCardBaseViewModel(Of Tortenix.Xperios.Models.DiscountCodeModel)
 
 #Region "Update"
 

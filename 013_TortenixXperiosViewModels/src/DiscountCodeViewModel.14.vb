@@ -4,7 +4,6 @@ Imports XperiosDataProxy = Tortenix.Xperios.DataProxy
 Imports XperiosViewModels = Tortenix.Xperios.ViewModels
 
 Partial Public Class DiscountCodeViewModel
-    Inherits RecordCardBaseViewModel(Of XperiosModels.DiscountCodeModel)
 
     ''' <summary>
     ''' Loads the six pick lists one at a time, each awaited in turn, so the total wait is the

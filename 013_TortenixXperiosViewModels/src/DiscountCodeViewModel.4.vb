@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class DiscountCodeViewModel
-    Inherits RecordCardBaseViewModel(Of DiscountCodeModel)
 
 #Region "LookupModels"
 

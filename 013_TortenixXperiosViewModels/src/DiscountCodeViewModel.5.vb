@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.ComponentModelExt
 Imports Tortenix.Xperios.Core
 
 Partial Public Class DiscountCodeViewModel
-  Inherits RecordCardBaseViewModel(Of Global.Tortenix.Xperios.Models.DiscountCodeModel)
 
   ''' <summary>
   ''' Every EventID_ field on this screen is read from the linked event in EventID_EventLK and has

@@ -7,7 +7,6 @@ Imports System.Text.Json
 Imports System.Dynamic
 Imports System.Threading
 Partial Public Class DiscountCodeViewModel
-    Inherits RecordCardBaseViewModel(Of DiscountCodeModel)
 
 #Region "EventID_ActivityLK"
 

@@ -1,6 +1,5 @@
 #If Not EXCLUDE_ADDITIONAL_MODULES Then
 Partial Public Class DiscountCodeViewModel
-	Inherits RecordCardBaseViewModel(Of Tortenix.Xperios.Models.DiscountCodeModel)
 
 	#Region "LK_ExamSession"
 

@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.Models.DiscountCodeModel
 Imports SkiaSharp
 
 Partial Public Class DiscountCodeViewModel
-    Inherits RecordCardBaseViewModel(Of DiscountCodeModel)
 
     'tblExamSession' table field properties:
 

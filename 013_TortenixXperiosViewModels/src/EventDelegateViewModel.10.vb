@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Core.TortenixCoreEnums
 Imports Tortenix.Xperios.Core.XperiosModuleEnums
 Partial Public Class EventDelegateViewModel
-    Inherits PupilActivityViewModel
 #Region "Field Properties"
 
     ''' <summary>

@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Core.TortenixCoreEnums
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class EventDelegateViewModel
-    Inherits PupilActivityViewModel
 
 #Region "Form Properties"
     ''' <summary>

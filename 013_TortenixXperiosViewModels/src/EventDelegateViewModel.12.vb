@@ -7,7 +7,6 @@ Imports Tortenix.Xperios.Models.eActivityBookings
 
 
 Partial Public Class EventDelegateViewModel
-    Inherits PupilActivityViewModel
 
     ''' <summary>
     ''' Over Capacity Option

@@ -2,7 +2,6 @@ Imports Tortenix.Core.ViewModels
 Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class EventDelegateViewModel
-	Inherits PupilActivityViewModel
 
 #Region "Debtor Field"
 
@@ -16,45 +15,6 @@ Partial Public Class EventDelegateViewModel
 			' No linked debtor record also reads as not archived.
 			If lkValue Is Nothing Then Return Nothing
 			Return lkValue.Archive
-		End Get
-	End Property
-	''' <summary>
-	''' Gets Label of <see cref="Debtor_Archive"/>
-	''' </summary>
-	Public ReadOnly Property Debtor_Archive_Label As String
-		Get
-			Dim lang As String = ""
-			' A label supplied through UserGetLabelDsc takes precedence over the language
-			' lookup; every _Label property here follows the same pattern.
-			If Me.UserGetLabelDsc("Debtor_Archive", lang) Then
-				Return lang
-			Else
-				Return XperiosLanguage.GetLanguageString("Archive", "Archive")
-			End If
-		End Get
-	End Property
-	''' <summary>
-	''' Checks visiblity of <see cref="Debtor_Archive"/>
-	''' </summary>
-	Public ReadOnly Property Debtor_Archive_Visible As Boolean
-		Get
-			' An explicit Hide or Show wins. With NotDefined the flag is shown in both view
-			' and edit mode, since a Boolean has no empty state to hide. Any other result
-			' hides.
-			Select Case Me.UserCodeCheckVisibility("Debtor_Archive")
-				Case TortenixCoreEnums.CheckVisibilityEnum.Hide
-					Return False
-				Case TortenixCoreEnums.CheckVisibilityEnum.Show
-					Return True
-				Case TortenixCoreEnums.CheckVisibilityEnum.NotDefined
-					If Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
-						Return True 'Show the code
-					Else
-						Return True 'Show the code.  Edit mode and based on visiblity of others.
-					End If
-				Case Else
-					Return False 'Default.  False.  thus Hide.
-			End Select
 		End Get
 	End Property
 #End Region
@@ -163,200 +123,11 @@ Partial Public Class EventDelegateViewModel
 	End Property
 #End Region
 #Region "DiscountCodeID_DiscountCode LK Field"
-	''' <summary>
-	''' Gets DiscountCode value of <see cref="DiscountCodeID_DiscountCodeLK"/>
-	''' </summary>
-	<Core.VSEditor("tblDiscountCode", "DiscountCode", MaxLength:=50)>
-	Public ReadOnly Property DiscountCodeID_DiscountCode As String
-		Get
-			If Core.ViewModels.Bootstrapper.IsDesignMode Then Return "(DiscountCode Value)"
-			Return Me.DiscountCodeID_DiscountCodeLK?.DiscountCode
-		End Get
-	End Property
-	''' <summary>
-	''' Gets Label of <see cref="DiscountCodeID_DiscountCode"/>
-	''' </summary>
-	Public ReadOnly Property DiscountCodeID_DiscountCode_Label As String
-		Get
-			Dim lang As String = ""
-			If Me.UserGetLabelDsc("DiscountCodeID_DiscountCode", lang) Then
-				Return lang
-			Else
-				Return XperiosLanguage.GetLanguageString("DiscountCode", "Discount Code")
-			End If
-		End Get
-	End Property
-	''' <summary>
-	''' Checks visiblity of <see cref="DiscountCodeID_DiscountCode"/>
-	''' </summary>
-	Public ReadOnly Property DiscountCodeID_DiscountCode_Visible As Boolean
-		Get
-			' An explicit Hide or Show from the user hook wins. NotDefined falls back to the
-			' default rule: in view mode hide when empty, otherwise show. Any other result
-			' hides.
-			Select Case Me.UserCodeCheckVisibility("DiscountCodeID_DiscountCode")
-				Case TortenixCoreEnums.CheckVisibilityEnum.Hide
-					Return False
-				Case TortenixCoreEnums.CheckVisibilityEnum.Show
-					Return True
-				Case TortenixCoreEnums.CheckVisibilityEnum.NotDefined
-					If Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
-						' In Visual Basic a string compared with "" is equal when it is
-						' Nothing or empty, so a missing discount code and a blank one are
-						' both hidden in view mode.
-						If Me.DiscountCodeID_DiscountCode = "" Then Return False 'Empty, so do not display.
-						Return True 'Show the code
-					Else
-						Return True 'Show the code.  Edit mode and based on visiblity of others.
-					End If
-				Case Else
-					Return False 'Default.  False.  thus Hide.
-			End Select
-		End Get
-	End Property
 #End Region
 #Region "DiscountCodeID_DiscountCodeDsc LK Field"
-	''' <summary>
-	''' Gets DiscountCodeDsc value of <see cref="DiscountCodeID_DiscountCodeLK"/>
-	''' </summary>
-	<Core.VSEditor("tblDiscountCode", "DiscountCodeDsc", MaxLength:=255)>
-	Public ReadOnly Property DiscountCodeID_DiscountCodeDsc As String
-		Get
-			If Core.ViewModels.Bootstrapper.IsDesignMode Then Return "(DiscountCodeDsc Value)"
-			Return Me.DiscountCodeID_DiscountCodeLK?.DiscountCodeDsc
-		End Get
-	End Property
-	''' <summary>
-	''' Gets Label of <see cref="DiscountCodeID_DiscountCodeDsc"/>
-	''' </summary>
-	Public ReadOnly Property DiscountCodeID_DiscountCodeDsc_Label As String
-		Get
-			Dim lang As String = ""
-			If Me.UserGetLabelDsc("DiscountCodeID_DiscountCodeDsc", lang) Then
-				Return lang
-			Else
-				Return XperiosLanguage.GetLanguageString("DiscountCodeDsc", "Discount Code")
-			End If
-		End Get
-	End Property
-	''' <summary>
-	''' Checks visiblity of <see cref="DiscountCodeID_DiscountCodeDsc"/>
-	''' </summary>
-	Public ReadOnly Property DiscountCodeID_DiscountCodeDsc_Visible As Boolean
-		Get
-			Select Case Me.UserCodeCheckVisibility("DiscountCodeID_DiscountCodeDsc")
-				Case TortenixCoreEnums.CheckVisibilityEnum.Hide
-					Return False
-				Case TortenixCoreEnums.CheckVisibilityEnum.Show
-					Return True
-				Case TortenixCoreEnums.CheckVisibilityEnum.NotDefined
-					If Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
-						If Me.DiscountCodeID_DiscountCodeDsc = "" Then Return False 'Empty, so do not display.
-						Return True 'Show the code
-					Else
-						Return True 'Show the code.  Edit mode and based on visiblity of others.
-					End If
-				Case Else
-					Return False 'Default.  False.  thus Hide.
-			End Select
-		End Get
-	End Property
 #End Region
 #Region "DiscountCodeID_DiscountCodeType LK Field"
-	''' <summary>
-	''' Gets DiscountCodeType value of <see cref="DiscountCodeID_DiscountCodeLK"/>
-	''' </summary>
-	<Core.VSEditor("tblDiscountCode", "DiscountCodeType", MaxLength:=1)>
-	Public ReadOnly Property DiscountCodeID_DiscountCodeType As String
-		Get
-			' Design mode returns "P", so the designer shows the formatted type as Percentage.
-			If Core.ViewModels.Bootstrapper.IsDesignMode Then Return "P"
-			Return Me.DiscountCodeID_DiscountCodeLK?.DiscountCodeType
-		End Get
-	End Property
-	''' <summary>
-	''' Gets formatted value of <see cref="DiscountCodeID_DiscountCodeType"/>
-	''' </summary>
-	Public ReadOnly Property DiscountCodeID_DiscountCodeType_Formatted As String
-		Get
-			Dim value As String = ""
-			' A formatted value supplied through UserGetFormattedValue takes precedence;
-			' otherwise the one-letter type code is mapped to a name.
-			If Me.UserGetFormattedValue("DiscountCodeID_DiscountCodeType", value) Then
-				Return value
-			Else
-				If Me.DiscountCodeID_DiscountCodeType Is Nothing Then
-					Return ""
-				Else
-					' Only "P" and "V" are known. Any other code, including an empty one,
-					' formats as "".
-					Select Case Me.DiscountCodeID_DiscountCodeType
-						Case "P"
-							Return "Percentage"
-						Case "V"
-							Return "Value"
-						Case Else
-							Return ""
-					End Select
-				End If
-			End If
-		End Get
-	End Property
-	''' <summary>
-	''' Gets Label of <see cref="DiscountCodeID_DiscountCodeType"/>
-	''' </summary>
-	Public ReadOnly Property DiscountCodeID_DiscountCodeType_Label As String
-		Get
-			Dim lang As String = ""
-			If Me.UserGetLabelDsc("DiscountCodeID_DiscountCodeType", lang) Then
-				Return lang
-			Else
-				Return XperiosLanguage.GetLanguageString("DiscountCodeType", "Discount Code Type")
-			End If
-		End Get
-	End Property
-	''' <summary>
-	''' Checks visiblity of <see cref="DiscountCodeID_DiscountCodeType"/>
-	''' </summary>
-	Public ReadOnly Property DiscountCodeID_DiscountCodeType_Visible As Boolean
-		Get
-			Select Case Me.UserCodeCheckVisibility("DiscountCodeID_DiscountCodeType")
-				Case TortenixCoreEnums.CheckVisibilityEnum.Hide
-					Return False
-				Case TortenixCoreEnums.CheckVisibilityEnum.Show
-					Return True
-				Case TortenixCoreEnums.CheckVisibilityEnum.NotDefined
-					If Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
-						If Me.DiscountCodeID_DiscountCodeType = "" Then Return False 'Empty, so do not display.
-						Return True 'Show the code
-					Else
-						Return True 'Show the code.  Edit mode and based on visiblity of others.
-					End If
-				Case Else
-					Return False 'Default.  False.  thus Hide.
-			End Select
-		End Get
-	End Property
 #Region "Percentage Field"
-	''' <summary>
-	''' Checks visiblity of <see cref="DiscountCodeID_DiscountCodeType_Percentage"/>
-	''' </summary>
-	Public ReadOnly Property DiscountCodeID_DiscountCodeType_Percentage_Visible As Boolean
-		Get
-			' Unlike the other visibility rules, NotDefined here always shows, whatever the
-			' view mode or the current type code.
-			Select Case Me.UserCodeCheckVisibility("DiscountCodeID_DiscountCodeType_Percentage")
-				Case TortenixCoreEnums.CheckVisibilityEnum.Hide
-					Return False
-				Case TortenixCoreEnums.CheckVisibilityEnum.Show
-					Return True
-				Case TortenixCoreEnums.CheckVisibilityEnum.NotDefined
-					Return True
-				Case Else
-					Return False 'Default.  False.  thus Hide.
-			End Select
-		End Get
-	End Property
 #End Region
 #Region "Value Field"
 	''' <summary>

@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class EventDelegateViewModel
-    Inherits ViewModels.PupilActivityViewModel
 
     ''' <summary>
     ''' Each pupil field here comes as a set of properties. The value is read through

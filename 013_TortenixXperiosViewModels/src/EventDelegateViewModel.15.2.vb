@@ -2,7 +2,6 @@ Imports Tortenix.Core
 Imports Tortenix.Core.ViewModels
 
 Partial Public Class EventDelegateViewModel
-    Inherits PupilActivityViewModel
 
     ''' <summary>
     ''' Visibility rule used throughout: No hides and Yes shows. AutoShowIfHasValue always shows in
@@ -52,9 +51,6 @@ Partial Public Class EventDelegateViewModel
         End Get
     End Property
 
-    Public Async Function EnsureInvoiceTransID_DLInvoiceLKLoadedAsync() As Task
-        If (Me.InvoiceTransID_DLInvoiceLK Is Nothing) Then Exit Function
-    End Function
     Public Property InvoiceTransID_DLInvoiceLK As LKDLInvoiceViewModel
         Get
             ' An empty key drops any cached lookup, so a stale invoice cannot outlive a cleared
@@ -343,181 +339,9 @@ Partial Public Class EventDelegateViewModel
         End Get
     End Property
 
-    <VSEditor("tblDLInvoice", "OrderNo", MaxLength:=50)>
-    Public ReadOnly Property InvoiceTransID_OrderNo As String
-        Get
-            If (Bootstrapper.IsDesignMode) Then Return "(OrderNo Value)"
-            Return Me.InvoiceTransID_DLInvoiceLK?.OrderNo
-        End Get
-    End Property
-    Public ReadOnly Property InvoiceTransID_OrderNo_Label As String
-        Get
-            Dim lbl As String = ""
-            If (UserGetLabelDsc("InvoiceTransID_OrderNo", lbl)) Then Return lbl
-            Return [Shared].ViewModels.XperiosLanguage.GetLanguageString("OrderNo", "Order No")
-        End Get
-    End Property
-    Public ReadOnly Property InvoiceTransID_OrderNo_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("InvoiceTransID_OrderNo")
-                Case TortenixCoreEnums.CheckVisibilityEnum.No : Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Yes : Return True
-                ' As with Status, a Nothing order number compares equal to "" and is hidden
-                ' outside edit mode.
-                Case TortenixCoreEnums.CheckVisibilityEnum.AutoShowIfHasValue : If (MyBase.ViewMode = TortenixCoreEnums.ViewModeEnum.Edit) Then Return True Else Return If(InvoiceTransID_OrderNo = "", False, True)
-                Case Else : Return False
-            End Select
-        End Get
-    End Property
 
-    <VSEditor("tblDLInvoice", "InvoiceHeading", MaxLength:=255)>
-    Public ReadOnly Property InvoiceTransID_InvoiceHeading As String
-        Get
-            If (Bootstrapper.IsDesignMode) Then Return "(InvoiceHeading Value)"
-            Return Me.InvoiceTransID_DLInvoiceLK?.InvoiceHeading
-        End Get
-    End Property
-    Public ReadOnly Property InvoiceTransID_InvoiceHeading_Label As String
-        Get
-            Dim lbl As String = ""
-            If (UserGetLabelDsc("InvoiceTransID_InvoiceHeading", lbl)) Then Return lbl
-            Return [Shared].ViewModels.XperiosLanguage.GetLanguageString("InvoiceHeading", "Invoice Heading")
-        End Get
-    End Property
-    Public ReadOnly Property InvoiceTransID_InvoiceHeading_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("InvoiceTransID_InvoiceHeading")
-                Case TortenixCoreEnums.CheckVisibilityEnum.No : Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Yes : Return True
-                ' A Nothing or empty heading is hidden outside edit mode, because = treats Nothing
-                ' as "".
-                Case TortenixCoreEnums.CheckVisibilityEnum.AutoShowIfHasValue : If (MyBase.ViewMode = TortenixCoreEnums.ViewModeEnum.Edit) Then Return True Else Return If(InvoiceTransID_InvoiceHeading = "", False, True)
-                Case Else : Return False
-            End Select
-        End Get
-    End Property
 
-    <VSEditor("tblDLInvoice", "AcademicYear")>
-    Public ReadOnly Property InvoiceTransID_AcademicYear As Guid
-        Get
-            If (Bootstrapper.IsDesignMode) Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Return Me.InvoiceTransID_DLInvoiceLK?.AcademicYear
-        End Get
-    End Property
-    Public ReadOnly Property InvoiceTransID_AcademicYear_Label As String
-        Get
-            Dim lbl As String = ""
-            If (UserGetLabelDsc("InvoiceTransID_AcademicYear", lbl)) Then Return lbl
-            Return [Shared].ViewModels.XperiosLanguage.GetLanguageString("AcademicYear", "Academic Year")
-        End Get
-    End Property
-    Public ReadOnly Property InvoiceTransID_AcademicYear_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("InvoiceTransID_AcademicYear")
-                Case TortenixCoreEnums.CheckVisibilityEnum.No : Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Yes : Return True
-                ' Unlike the term, the academic year is shown in auto mode in both view and edit
-                ' mode.
-                Case TortenixCoreEnums.CheckVisibilityEnum.AutoShowIfHasValue : Return True
-                Case Else : Return False
-            End Select
-        End Get
-    End Property
 
-    <VSEditor("tblDLInvoice", "AcademicYearTerm")>
-    Public ReadOnly Property InvoiceTransID_AcademicYearTerm As Guid?
-        Get
-            If (Bootstrapper.IsDesignMode) Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Return Me.InvoiceTransID_DLInvoiceLK?.AcademicYearTerm
-        End Get
-    End Property
-    Public ReadOnly Property InvoiceTransID_AcademicYearTerm_Label As String
-        Get
-            Dim lbl As String = ""
-            If (UserGetLabelDsc("InvoiceTransID_AcademicYearTerm", lbl)) Then Return lbl
-            Return [Shared].ViewModels.XperiosLanguage.GetLanguageString("AcademicYearTerm", "Academic Year Term")
-        End Get
-    End Property
-    Public ReadOnly Property InvoiceTransID_AcademicYearTerm_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("InvoiceTransID_AcademicYearTerm")
-                Case TortenixCoreEnums.CheckVisibilityEnum.No : Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Yes : Return True
-                ' The term is nullable, so absence is tested with Is Nothing rather than a default
-                ' comparison.
-                Case TortenixCoreEnums.CheckVisibilityEnum.AutoShowIfHasValue : If (MyBase.ViewMode = TortenixCoreEnums.ViewModeEnum.Edit) Then Return True Else Return If(InvoiceTransID_AcademicYearTerm Is Nothing, False, True)
-                Case Else : Return False
-            End Select
-        End Get
-    End Property
 
-    <VSEditor("tblDLInvoice", "InvoiceType")>
-    Public ReadOnly Property InvoiceTransID_InvoiceType As Byte
-        Get
-            If (Bootstrapper.IsDesignMode) Then Return 1
-            Return Me.InvoiceTransID_DLInvoiceLK?.InvoiceType
-        End Get
-    End Property
-    Public ReadOnly Property InvoiceTransID_InvoiceType_Formatted As String
-        Get
-            Dim s As String = ""
-            ' A user-defined formatted value takes precedence over the built-in type names.
-            If (UserGetFormattedValue("InvoiceTransID_InvoiceType", s)) Then Return s
-            ' Only the listed type numbers have names. Any other value, such as 3 or 14, formats
-            ' as "".
-            Select Case InvoiceTransID_InvoiceType
-                Case 1 : Return "Yearly Invoice"
-                Case 11 : Return "Audition"
-                Case 12 : Return "Event"
-                Case 13 : Return "Study"
-                Case 15 : Return "Exams Sessions"
-                Case 2 : Return "Termly Invoice"
-                Case Else : Return ""
-            End Select
-        End Get
-    End Property
-    Public ReadOnly Property InvoiceTransID_InvoiceType_Label As String
-        Get
-            Dim lbl As String = ""
-            If (UserGetLabelDsc("InvoiceTransID_InvoiceType", lbl)) Then Return lbl
-            Return [Shared].ViewModels.XperiosLanguage.GetLanguageString("InvoiceType", "Invoice Type")
-        End Get
-    End Property
-    Public ReadOnly Property InvoiceTransID_InvoiceType_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("InvoiceTransID_InvoiceType")
-                Case TortenixCoreEnums.CheckVisibilityEnum.No : Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Yes : Return True
-                ' Both branches return True, so the invoice type is always shown in auto mode,
-                ' even for a type with no name.
-                Case TortenixCoreEnums.CheckVisibilityEnum.AutoShowIfHasValue : If (MyBase.ViewMode = TortenixCoreEnums.ViewModeEnum.Edit) Then Return True Else Return True
-                Case Else : Return False
-            End Select
-        End Get
-    End Property
-    ''' <summary>
-    ''' Visibility of a single invoice type option. Auto mode shows it regardless of the current
-    ''' type.
-    ''' </summary>
-    Public ReadOnly Property InvoiceTransID_InvoiceType_YearlyInvoice_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("InvoiceTransID_InvoiceType_YearlyInvoice")
-                Case TortenixCoreEnums.CheckVisibilityEnum.No : Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Yes : Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.AutoShowIfHasValue : Return True
-                Case Else : Return False
-            End Select
-        End Get
-    End Property
-    Public ReadOnly Property InvoiceTransID_InvoiceType_AuditionInvoice_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("InvoiceTransID_InvoiceType_AuditionInvoice")
-                Case TortenixCoreEnums.CheckVisibilityEnum.No : Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Yes : Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.AutoShowIfHasValue : Return True
-                Case Else : Return False
-            End Select
-        End Get
-    End Property
 
 End Class

@@ -3,7 +3,6 @@ Imports System.Text, Tortenix.Xperios.Client.Document
 Imports System.Text.RegularExpressions, System.Web
 
 Partial Public Class EventDelegateViewModel
-    Inherits PupilActivityViewModel
 
 #Region "Data Inputs Header Section Level"
 #Region "PupilID_SchoolYearOffset_Visible"

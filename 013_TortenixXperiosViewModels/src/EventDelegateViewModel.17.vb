@@ -7,7 +7,6 @@ Imports Azure.Storage.Blobs.Models
 Imports System.Threading
 Imports Tortenix.Xperios.Core
 Partial Public Class EventDelegateViewModel
-    Inherits PupilActivityViewModel
 
 #Region "tblPupil Pupil Record"
 

@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.Models
 ''' Provides a container for viewing and interacting with an Event Delegate as a Pupil Activity.
 ''' </summary>
 Partial Public Class EventDelegateViewModel
-    Inherits PupilActivityViewModel
 
 #Region " Load "
 
@@ -114,24 +113,7 @@ Partial Public Class EventDelegateViewModel
         Return New ServerReplyContext
     End Function
 
-    ''' <summary>
-    ''' Loads the item if it has not been loaded yet
-    ''' </summary>
-    Public Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
-        ' The item is read only when no model is present yet, at level 0.
-        If ItemModel Is Nothing Then
-            Return Await GetItemAsync(0)
-        End If
 
-        Return New ServerReplyContext
-    End Function
-
-    ''' <summary>
-    ''' Reads the item for this Event Delegate
-    ''' </summary>
-    Public Overloads Async Function GetItemAsync(ByVal level As Integer) As Task(Of ServerReplyContext)
-        Return Await GetItemAsync(EventDelegate, level)
-    End Function
 
 #End Region
 

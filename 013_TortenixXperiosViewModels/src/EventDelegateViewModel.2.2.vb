@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.Client
 Imports System.Runtime.CompilerServices
 
 Partial Public Class EventDelegateViewModel
-    Inherits PupilActivityViewModel
 
     ''' <summary>
     ''' Every editable property here follows one pattern. The getter reads design data first, then
@@ -628,40 +627,4 @@ Partial Public Class EventDelegateViewModel
         End Get
     End Property
 
-    Public Overrides Property Remission As Guid?
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            ElseIf ItemModel IsNot Nothing Then
-                ' A missing remission is returned as Nothing, so the remission reads as not set.
-                If ItemModel.Remission.HasValue = True Then
-                    Return CType(ItemModel.Remission.Value, Guid)
-                Else
-                    Return Nothing
-                End If
-            ElseIf LKEventDelegateViewModel IsNot Nothing Then
-                Return LKEventDelegateViewModel.GetValue(Of Guid?)("Remission")
-            Else
-                Return Nothing
-            End If
-        End Get
-        Set(ByVal value As Guid?)
-            If ItemModel IsNot Nothing Then
-                ' System.Nullable(Of Guid) is the same type as Guid?. The old value is kept with
-                ' its no-value state so PropertyModified can record a change from empty.
-                Dim oldValue As System.Nullable(Of Guid) = ItemModel.Remission
-                If ChangePropertyValue(ItemModel.Remission, value, "Remission") = True Then
-                    RaisePropertyChanged("Remission")
-                    ' This setter refreshes only Remission_Visible, with no lookup-display
-                    ' property, unlike LeaveReason and PupilID. A display bound to the remission
-                    ' lookup is not refreshed from here.
-                    RaisePropertyChanged("Remission_Visible")
-                End If
-                ItemModel.MarkAsModified()
-                If Attached = True Then ParentCollection.Modified = True
-                Modified = True
-                PropertyModified("Remission", oldValue, True)
-            End If
-        End Set
-    End Property
 End Class

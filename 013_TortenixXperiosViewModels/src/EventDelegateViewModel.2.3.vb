@@ -3,76 +3,9 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.[Shared].ViewModels
 
 Partial Public Class EventDelegateViewModel
-    Inherits PupilActivityViewModel
 
 
 #Region "Bursary2"
-    ''' <summary>
-    ''' The value is read from design mode first, then ItemModel, then LKEventDelegateViewModel,
-    ''' and otherwise Nothing. Only ItemModel can be written.
-    ''' </summary>
-    Public Overrides Property Bursary2 As Guid?
-        Get
-            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
-                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Else
-                If Not ItemModel Is Nothing Then
-                    If ItemModel.Bursary2.HasValue Then
-                        Return ItemModel.Bursary2
-                    Else
-                        Return Nothing
-                    End If
-                ElseIf Not Me.LKEventDelegateViewModel Is Nothing Then
-                    ' The lookup is by name, so this string must match the field name exactly.
-                    ' Renaming the property without changing it breaks the fallback read.
-                    Return Me.LKEventDelegateViewModel.GetValue(Of Guid?)("Bursary2")
-                Else
-                    Return Nothing
-                End If
-            End If
-        End Get
-
-        Set(value As Guid?)
-            ' Without ItemModel the assignment is dropped. A value shown through the
-            ' LKEventDelegateViewModel fallback cannot be changed here.
-            If (ItemModel Is Nothing) Then
-                Exit Property
-            End If
-
-            ' The previous value is captured before ChangePropertyValue runs, so
-            ' PropertyModified receives the value as it was before this assignment.
-            Dim _oldValue As Guid? = ItemModel.Bursary2
-
-            If ChangePropertyValue(ItemModel.Bursary2, value, "Bursary2") Then
-
-
-                Me.RaisePropertyChanged("Bursary2")
-                ' Bursary2_Visible depends on whether Bursary2 has a value in view mode, so it
-                ' is re-raised with the value.
-                Me.RaisePropertyChanged("Bursary2_Visible")
-
-                ' Bindings to Bursary2_Bursary2LK are refreshed whenever the key changes.
-                Me.RaisePropertyChanged("Bursary2_Bursary2LK")
-
-            End If
-
-            ' These lines run whether or not ChangePropertyValue reported a change. Assigning
-            ' the same value still marks the item, the parent collection and this view model
-            ' as modified and still calls PropertyModified.
-            ItemModel.MarkAsModified()
-            ' ParentCollection is only flagged while this view model is attached.
-            If (Me.Attached = True) Then
-                ParentCollection.Modified = True
-            End If
-
-            ' Me.Modified is set after the item and collection flags, and PropertyModified is
-            ' called last with the old value.
-            Me.Modified = True
-            PropertyModified("Bursary2", _oldValue, True)
-
-        End Set
-
-    End Property
 
     Public Overrides ReadOnly Property Bursary2_Label As String
 

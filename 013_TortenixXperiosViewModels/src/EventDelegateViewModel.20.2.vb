@@ -5,151 +5,16 @@ Imports Ccve = Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum
 Imports Vme = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum
 
 Partial Public Class EventDelegateViewModel
-  Inherits PupilActivityViewModel
 
-  ''' <summary>
-  ''' Every visibility property follows one rule: Hide and Show are final, Unspecified falls back to
-  ''' the field's own default, and any other value hides the field.
-  ''' </summary>
-  Public ReadOnly Property [EventID_OfferInstallments_Visible] As Boolean
-    Get
-      Select Case UserCodeCheckVisibility("EventID_OfferInstallments")
-        Case Ccve.Hide
-          Return False
-        Case Ccve.Show
-          Return True
-        Case Ccve.Unspecified
-          Return True
-        Case Else
-          Return False
-      End Select
-    End Get
-  End Property
 
-  <VSEditor("tblEvent", "PaymentDueBy")>
-  Public ReadOnly Property [EventID_PaymentDueBy] As Date
-    Get
-      '///<AutoGenStart>
-      If Bootstrapper.IsDesignMode Then
-        ' This is a design-time placeholder so the designer can render the field without a loaded
-        ' event.
-        Return "01-Jan-2000"
-      Else
-        Return EventID_EventLK?.PaymentDueBy
-      End If
-      '///<AutoGenEnd>
-    End Get
-  End Property
 
-  Public ReadOnly Property [EventID_PaymentDueBy_Formatted] As String
-    Get
-      Dim result As String = ""
 
-      ' A user-supplied format takes precedence, and the built-in format is used only when that
-      ' call reports False.
-      If Not UserGetFormattedValue("EventID_PaymentDueBy", result) Then
-        ' The fallback is a two-digit day, the abbreviated month name in the current UI culture
-        ' and a two-digit year, separated by hyphens.
-        result = String.Format(Threading.Thread.CurrentThread.CurrentUICulture, "{0:dd-MMM-yy}", EventID_PaymentDueBy)
-      End If
 
-      Return result
-    End Get
-  End Property
 
-  Public ReadOnly Property [EventID_PaymentDueBy_Label] As String
-    Get
-      Dim result As String = ""
-      ' A user-defined label takes precedence, and otherwise the "PaymentDueBy" language string is
-      ' used with "Payment Due By" as its fallback text.
-      If Not UserGetLabelDsc("EventID_PaymentDueBy", result) Then
-        result = XperiosLanguage.GetLanguageString("PaymentDueBy", "Payment Due By")
-      End If
-      Return result
-    End Get
-  End Property
 
-  Public ReadOnly Property [EventID_PaymentDueBy_Visible] As Boolean
-    Get
-      Select Case UserCodeCheckVisibility("EventID_PaymentDueBy")
-        Case Ccve.Hide
-          Return False
-        Case Ccve.Show
-          Return True
-        Case Ccve.Unspecified
-          ' Nothing for a Date is its default value, the first day of year 1, so only that value
-          ' counts as empty and hides the field in View mode.
-          If Me.ViewMode <> Vme.View OrElse EventID_PaymentDueBy <> Nothing Then
-            Return True
-          Else
-            Return False
-          End If
-        Case Else
-          Return False
-      End Select
-    End Get
-  End Property
 
-  <VSEditor("tblEvent", "RequestExperience")>
-  Public ReadOnly Property [EventID_RequestExperience] As Boolean
-    Get
-      '///<AutoGenStart>
-      If Bootstrapper.IsDesignMode Then
-        Return False
-      Else
-        Return EventID_EventLK?.RequestExperience
-      End If
-      '///<AutoGenEnd>
-    End Get
-  End Property
 
-  Public ReadOnly Property [EventID_RequestExperience_Label] As String
-    Get
-      Dim result As String = ""
-      If Not UserGetLabelDsc("EventID_RequestExperience", result) Then
-        result = XperiosLanguage.GetLanguageString("RequestExperience", "Request Experience")
-      End If
-      Return result
-    End Get
-  End Property
 
-  Public ReadOnly Property [EventID_RequestExperience_Visible] As Boolean
-    Get
-      Select Case UserCodeCheckVisibility("EventID_RequestExperience")
-        Case Ccve.Hide
-          Return False
-        Case Ccve.Show
-          Return True
-        Case Ccve.Unspecified
-          Return True
-        Case Else
-          Return False
-      End Select
-    End Get
-  End Property
-
-  <VSEditor("tblEvent", "RequestReason")>
-  Public ReadOnly Property [EventID_RequestReason] As Boolean
-    Get
-      '///<AutoGenStart>
-      If Bootstrapper.IsDesignMode Then
-        Return False
-      Else
-        Return EventID_EventLK?.RequestReason
-      End If
-      '///<AutoGenEnd>
-    End Get
-  End Property
-
-  Public ReadOnly Property [EventID_RequestReason_Label] As String
-    Get
-      Dim result As String = ""
-      If Not UserGetLabelDsc("EventID_RequestReason", result) Then
-        result = XperiosLanguage.GetLanguageString("RequestReason", "Request Reason")
-      End If
-      Return result
-    End Get
-  End Property
 
   Public ReadOnly Property [EventID_RequestReason_Visible] As Boolean
     Get

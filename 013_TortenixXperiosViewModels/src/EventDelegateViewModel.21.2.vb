@@ -13,7 +13,6 @@ Imports System.Runtime.CompilerServices
 Imports System.Security.Cryptography
 Imports System.Xml.Serialization
 Partial Public Class EventDelegateViewModel
-    Inherits PupilActivityViewModel
 #Region "EventDelegateViewModel"
 
 #Region "Binding Store Fields - Plain Value Family"
@@ -492,44 +491,11 @@ Found:
             Return False
         End Get
     End Property
-    Public ReadOnly Property AdditionalInformationForm_TortenixFormType_NoteOfInterest_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("AdditionalInformationForm_TortenixFormType_NoteOfInterest")
-                Case CheckVisibilityEnum.AlwaysHidden : Return False
-                Case CheckVisibilityEnum.AlwaysVisible : Return True
-                Case CheckVisibilityEnum.UseDefault
-                    Return True
-            End Select
-            Return False
-        End Get
-    End Property
     <VSEditor("tblTortenixForm", "Archive")> Public ReadOnly Property AdditionalInformationForm_Archive As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return Nothing
             Return AdditionalInformationForm_TortenixFormLK?.Archive
 
-        End Get
-    End Property
-    Public ReadOnly Property AdditionalInformationForm_Archive_Label As String
-        Get
-            Dim lDscValue As String = ""
-            ' The language key "Archive" is shared with LeaveReason_Archive_Label, so a
-            ' translation of it changes both captions unless a user label is set.
-            If Me.UserGetLabelDsc("AdditionalInformationForm_Archive", lDscValue) = True Then Return lDscValue Else Return GetLanguageString("Archive", "Archive")
-        End Get
-    End Property
-    Public ReadOnly Property AdditionalInformationForm_Archive_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("AdditionalInformationForm_Archive")
-                Case CheckVisibilityEnum.AlwaysHidden : Return False
-                Case CheckVisibilityEnum.AlwaysVisible : Return True
-                Case CheckVisibilityEnum.UseDefault
-                    Select Case Me.ViewMode
-                        Case Else
-                            Return True
-                    End Select
-            End Select
-            Return False
         End Get
     End Property
 #End Region
@@ -585,57 +551,7 @@ LoadLK:
 
         End Get
     End Property
-    <VSEditor("tblPupil", "PupilNo")> Public ReadOnly Property PupilID_PupilNo As Integer              ' malesc3-25  
-        Get
-            ' In design mode 1 is returned instead of 0 so that the Read-mode visibility rule
-            ' for the pupil number does not hide the field.
-            If Bootstrapper.IsDesignMode Then Return 1
-            Return PupilID_PupilLK?.PupilNo
 
-        End Get
-    End Property
-
-    Public ReadOnly Property PupilID_PupilNo_Label As String ' malesc3-40
-        Get
-            Dim lDscValue As String = ""
-            If Me.UserGetLabelDsc("PupilID_PupilNo", lDscValue) = True Then Return lDscValue Else Return GetLanguageString("PupilNo", "Pupil No")
-        End Get
-    End Property
-    Public ReadOnly Property PupilID_PupilNo_Visible As Boolean ' malesc3-35
-        Get
-            Select Case UserCodeCheckVisibility("PupilID_PupilNo")
-                Case CheckVisibilityEnum.AlwaysHidden : Return False
-                Case CheckVisibilityEnum.AlwaysVisible : Return True
-                Case CheckVisibilityEnum.UseDefault
-                    Select Case Me.ViewMode
-                        Case ViewModeEnum.Read
-                            ' In Read mode a pupil number of 0, the Integer default, hides the
-                            ' field. In every other view mode it stays visible.
-                            If PupilID_PupilNo = Nothing Then Return False
-                            Return True
-                        Case Else
-                            Return True
-                    End Select
-            End Select
-
-            Return False
-        End Get
-    End Property
-    <VSEditor("tblContact", "LastName", MaxLength:=30)> Public ReadOnly Property PupilID_LastName As String
-        Get
-
-            If Bootstrapper.IsDesignMode Then Return "(LastName Value)"
-            ' This is Nothing when no pupil is linked or the pupil lookup is not cached. The
-            ' designer attribute limits the field to 30 characters.
-            Return PupilID_PupilLK?.LastName
-        End Get
-    End Property
-    Public ReadOnly Property PupilID_LastName_Label As String
-        Get
-            Dim lDscValue As String = ""
-            If Me.UserGetLabelDsc("PupilID_LastName", lDscValue) = True Then Return lDscValue Else Return GetLanguageString("LastName", "Last Name")
-        End Get
-    End Property
 #End Region
 
 #End Region

@@ -12,8 +12,7 @@ Imports Tortenix.Xperios.Shared.ViewModels
 ''' delegate. Each field comes with a value, a _Label, and a _Visible, and dates also have a
 ''' _Formatted.
 ''' </summary>
-Public Class EventDelegateViewModel
-    Inherits PupilActivityViewModel
+Public Partial Class EventDelegateViewModel
 
 #Region "tblPupil.PupilPremium"
 
@@ -200,332 +199,61 @@ Public Class EventDelegateViewModel
         End Get
     End Property
 
-    Public ReadOnly Property PupilID_ConsentDate4_Formatted As String
-        Get
-            Dim lFormat As String = ""
-            ' Same rule as ConsentDate1: a user format wins, otherwise dd-MMM-yy in the UI
-            ' culture, and "" when there is no date.
-            If (Not UserGetFormattedValue("PupilID_ConsentDate4", lFormat)) Then If (PupilID_ConsentDate4.HasValue) Then lFormat = String.Format(Threading.Thread.CurrentThread.CurrentUICulture, "{0:dd-MMM-yy}", PupilID_ConsentDate4)
-            Return lFormat
-        End Get
-    End Property
 
 
-    Public ReadOnly Property PupilID_ConsentDate4_Label As String
-        Get
-            Dim lLabel As String = ""
-            If (Not UserGetLabelDsc("PupilID_ConsentDate4", lLabel)) Then lLabel = XperiosLanguage.GetLanguageString("ConsentDate4", "Consent Date 4")
-            Return lLabel
-        End Get
-    End Property
 
-    Public ReadOnly Property PupilID_ConsentDate4_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("PupilID_ConsentDate4")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Contextual
-                    Select Case ViewMode
-                        Case TortenixCoreEnums.ViewModeEnum.Form : If (Not PupilID_ConsentDate4.HasValue) Then Return False Else Return True
-                        Case Else : Return True
-                    End Select
-                Case Else : Return False
-            End Select
-        End Get
-    End Property
 #End Region
 
 #Region "tblPupil.ConsentDate5"
 
-    <VSEditor("tblPupil", "ConsentDate5")>
-    Public ReadOnly Property PupilID_ConsentDate5 As Date?
-        Get
-            If Bootstrapper.IsDesignMode Then Return CDate("01-Jan-2000")
-            Return PupilID_PupilLK?.ConsentDate5
-        End Get
-    End Property
-
-    Public ReadOnly Property PupilID_ConsentDate5_Formatted As String
-        Get
-            Dim lFormat As String = ""
-            ' Same rule as ConsentDate1: a user format wins, otherwise dd-MMM-yy in the UI
-            ' culture, and "" when there is no date.
-            If (Not UserGetFormattedValue("PupilID_ConsentDate5", lFormat)) Then If (PupilID_ConsentDate5.HasValue) Then lFormat = String.Format(Threading.Thread.CurrentThread.CurrentUICulture, "{0:dd-MMM-yy}", PupilID_ConsentDate5)
-            Return lFormat
-        End Get
-    End Property
 
 
-    Public ReadOnly Property PupilID_ConsentDate5_Label As String
-        Get
-            Dim lLabel As String = ""
-            If (Not UserGetLabelDsc("PupilID_ConsentDate5", lLabel)) Then lLabel = XperiosLanguage.GetLanguageString("ConsentDate5", "Consent Date 5")
-            Return lLabel
-        End Get
-    End Property
 
-    Public ReadOnly Property PupilID_ConsentDate5_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("PupilID_ConsentDate5")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Contextual
-                    Select Case ViewMode
-                        Case TortenixCoreEnums.ViewModeEnum.Form : If (Not PupilID_ConsentDate5.HasValue) Then Return False Else Return True
-                        Case Else : Return True
-                    End Select
-                Case Else : Return False
-            End Select
-        End Get
-    End Property
+
 #End Region
 
 #Region "tblPupil.ConsentDate6"
 
-    <VSEditor("tblPupil", "ConsentDate6")>
-    Public ReadOnly Property PupilID_ConsentDate6 As Date?
-        Get
-            If Bootstrapper.IsDesignMode Then Return CDate("01-Jan-2000")
-            Return PupilID_PupilLK?.ConsentDate6
-        End Get
-    End Property
-
-    Public ReadOnly Property PupilID_ConsentDate6_Formatted As String
-        Get
-            Dim lFormat As String = ""
-            ' Same rule as ConsentDate1: a user format wins, otherwise dd-MMM-yy in the UI
-            ' culture, and "" when there is no date.
-            If (Not UserGetFormattedValue("PupilID_ConsentDate6", lFormat)) Then If (PupilID_ConsentDate6.HasValue) Then lFormat = String.Format(Threading.Thread.CurrentThread.CurrentUICulture, "{0:dd-MMM-yy}", PupilID_ConsentDate6)
-            Return lFormat
-        End Get
-    End Property
 
 
-    Public ReadOnly Property PupilID_ConsentDate6_Label As String
-        Get
-            Dim lLabel As String = ""
-            If (Not UserGetLabelDsc("PupilID_ConsentDate6", lLabel)) Then lLabel = XperiosLanguage.GetLanguageString("ConsentDate6", "Consent Date 6")
-            Return lLabel
-        End Get
-    End Property
 
-    Public ReadOnly Property PupilID_ConsentDate6_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("PupilID_ConsentDate6")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Contextual
-                    Select Case ViewMode
-                        Case TortenixCoreEnums.ViewModeEnum.Form : If (Not PupilID_ConsentDate6.HasValue) Then Return False Else Return True
-                        Case Else : Return True
-                    End Select
-                Case Else : Return False
-            End Select
-        End Get
-    End Property
+
 #End Region
 
 #Region "tblPupil.ConsentGiven1"
 
-    <VSEditor("tblPupil", "ConsentGiven1")>
-    Public ReadOnly Property PupilID_ConsentGiven1 As Boolean
-        Get
-            If Bootstrapper.IsDesignMode Then Return False
-            ' A missing pupil lookup and an unset flag both read as False, so the two cannot be
-            ' told apart here.
-            Return If(PupilID_PupilLK?.ConsentGiven1, False)
-        End Get
-    End Property
 
-    Public ReadOnly Property PupilID_ConsentGiven1_Label As String
-        Get
-            Dim lLabel As String = ""
-            If (Not UserGetLabelDsc("PupilID_ConsentGiven1", lLabel)) Then lLabel = XperiosLanguage.GetLanguageString("ConsentGiven1", "Consent Given 1")
-            Return lLabel
-        End Get
-    End Property
 
-    Public ReadOnly Property PupilID_ConsentGiven1_Visible As Boolean
-        Get
-            ' Contextual shows the flag in every view mode, even when it is False, unlike the
-            ' consent dates.
-            Select Case UserCodeCheckVisibility("PupilID_ConsentGiven1")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Contextual
-                    Select Case ViewMode
-                        Case Else : Return True
-                    End Select
-                Case Else : Return False
-            End Select
-        End Get
-    End Property
 #End Region
 
 #Region "tblPupil.ConsentGiven2"
 
-    <VSEditor("tblPupil", "ConsentGiven2")>
-    Public ReadOnly Property PupilID_ConsentGiven2 As Boolean
-        Get
-            If Bootstrapper.IsDesignMode Then Return False
-            ' A missing pupil lookup reads as False, the same as consent not given.
-            Return If(PupilID_PupilLK?.ConsentGiven2, False)
-        End Get
-    End Property
 
-    Public ReadOnly Property PupilID_ConsentGiven2_Label As String
-        Get
-            Dim lLabel As String = ""
-            If (Not UserGetLabelDsc("PupilID_ConsentGiven2", lLabel)) Then lLabel = XperiosLanguage.GetLanguageString("ConsentGiven2", "Consent Given 2")
-            Return lLabel
-        End Get
-    End Property
 
-    Public ReadOnly Property PupilID_ConsentGiven2_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("PupilID_ConsentGiven2")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Contextual
-                    Select Case ViewMode
-                        Case Else : Return True
-                    End Select
-                Case Else : Return False
-            End Select
-        End Get
-    End Property
 #End Region
 
 #Region "tblPupil.ConsentGiven3"
 
-    <VSEditor("tblPupil", "ConsentGiven3")>
-    Public ReadOnly Property PupilID_ConsentGiven3 As Boolean
-        Get
-            If Bootstrapper.IsDesignMode Then Return False
-            Return If(PupilID_PupilLK?.ConsentGiven3, False)
-        End Get
-    End Property
 
-    Public ReadOnly Property PupilID_ConsentGiven3_Label As String
-        Get
-            Dim lLabel As String = ""
-            If (Not UserGetLabelDsc("PupilID_ConsentGiven3", lLabel)) Then lLabel = XperiosLanguage.GetLanguageString("ConsentGiven3", "Consent Given 3")
-            Return lLabel
-        End Get
-    End Property
 
-    Public ReadOnly Property PupilID_ConsentGiven3_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("PupilID_ConsentGiven3")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Contextual
-                    Select Case ViewMode
-                        Case Else : Return True
-                    End Select
-                Case Else : Return False
-            End Select
-        End Get
-    End Property
 #End Region
 
 #Region "tblPupil.ConsentGiven4"
 
-    <VSEditor("tblPupil", "ConsentGiven4")>
-    Public ReadOnly Property PupilID_ConsentGiven4 As Boolean
-        Get
-            If Bootstrapper.IsDesignMode Then Return False
-            Return If(PupilID_PupilLK?.ConsentGiven4, False)
-        End Get
-    End Property
 
-    Public ReadOnly Property PupilID_ConsentGiven4_Label As String
-        Get
-            Dim lLabel As String = ""
-            If (Not UserGetLabelDsc("PupilID_ConsentGiven4", lLabel)) Then lLabel = XperiosLanguage.GetLanguageString("ConsentGiven4", "Consent Given 4")
-            Return lLabel
-        End Get
-    End Property
 
-    Public ReadOnly Property PupilID_ConsentGiven4_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("PupilID_ConsentGiven4")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Contextual
-                    Select Case ViewMode
-                        Case Else : Return True
-                    End Select
-                Case Else : Return False
-            End Select
-        End Get
-    End Property
 #End Region
 
 #Region "tblPupil.ConsentGiven5"
 
-    <VSEditor("tblPupil", "ConsentGiven5")>
-    Public ReadOnly Property PupilID_ConsentGiven5 As Boolean
-        Get
-            If Bootstrapper.IsDesignMode Then Return False
-            Return If(PupilID_PupilLK?.ConsentGiven5, False)
-        End Get
-    End Property
 
-    Public ReadOnly Property PupilID_ConsentGiven5_Label As String
-        Get
-            Dim lLabel As String = ""
-            If (Not UserGetLabelDsc("PupilID_ConsentGiven5", lLabel)) Then lLabel = XperiosLanguage.GetLanguageString("ConsentGiven5", "Consent Given 5")
-            Return lLabel
-        End Get
-    End Property
 
-    Public ReadOnly Property PupilID_ConsentGiven5_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("PupilID_ConsentGiven5")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Contextual
-                    Select Case ViewMode
-                        Case Else : Return True
-                    End Select
-                Case Else : Return False
-            End Select
-        End Get
-    End Property
 #End Region
 
 #Region "tblPupil.ConsentGiven6"
 
-    <VSEditor("tblPupil", "ConsentGiven6")>
-    Public ReadOnly Property PupilID_ConsentGiven6 As Boolean
-        Get
-            If Bootstrapper.IsDesignMode Then Return False
-            Return If(PupilID_PupilLK?.ConsentGiven6, False)
-        End Get
-    End Property
 
-    Public ReadOnly Property PupilID_ConsentGiven6_Label As String
-        Get
-            Dim lLabel As String = ""
-            If (Not UserGetLabelDsc("PupilID_ConsentGiven6", lLabel)) Then lLabel = XperiosLanguage.GetLanguageString("ConsentGiven6", "Consent Given 6")
-            Return lLabel
-        End Get
-    End Property
 
-    Public ReadOnly Property PupilID_ConsentGiven6_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("PupilID_ConsentGiven6")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Contextual
-                    Select Case ViewMode
-                        Case Else : Return True
-                    End Select
-                Case Else : Return False
-            End Select
-        End Get
-    End Property
 #End Region
 
 #Region "tblRemission.RemissionID"
@@ -605,77 +333,11 @@ Public Class EventDelegateViewModel
 
 #End Region
 
-    <VSEditor("tblRemission", "RemissionDsc", MaxLength:=50)>
-    Public ReadOnly Property Remission_RemissionDsc As String
-        Get
-            If Bootstrapper.IsDesignMode Then Return "(RemissionDsc Value)"
-            ' Nothing when there is no remission lookup, so callers must accept a null
-            ' description.
-            Return Remission_RemissionLK?.RemissionDsc
-        End Get
-    End Property
 
-    Public ReadOnly Property Remission_RemissionDsc_Label As String
-        Get
-            Dim lLabel As String = ""
-            ' The user key is Remission_RemissionDsc but the language key is RemissionDsc, so
-            ' renaming one does not rename the other.
-            If (Not UserGetLabelDsc("Remission_RemissionDsc", lLabel)) Then lLabel = XperiosLanguage.GetLanguageString("RemissionDsc", "Remission")
-            Return lLabel
-        End Get
-    End Property
 
-    Public ReadOnly Property Remission_RemissionDsc_Visible As Boolean
-        Get
-            ' Hide and Show override the data. Contextual hides an empty description only in Form
-            ' mode.
-            Select Case UserCodeCheckVisibility("Remission_RemissionDsc")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Contextual
-                    Select Case ViewMode
-                        ' VB string equality treats Nothing as equal to "". With no remission
-                        ' lookup the description counts as empty, so it is hidden in Form mode.
-                        Case TortenixCoreEnums.ViewModeEnum.Form : If (Remission_RemissionDsc = "") Then Return False Else Return True
-                        Case Else : Return True
-                    End Select
-                Case Else : Return False
-            End Select
-        End Get
-    End Property
 
-    <VSEditor("tblRemission", "RemissionFullDsc", MaxLength:=500)>
-    Public ReadOnly Property Remission_RemissionFullDsc As String
-        Get
-            If Bootstrapper.IsDesignMode Then Return "(RemissionFullDsc Value)"
-            Return Remission_RemissionLK?.RemissionFullDsc
-        End Get
-    End Property
 
-    Public ReadOnly Property Remission_RemissionFullDsc_Label As String
-        Get
-            Dim lLabel As String = ""
-            If (Not UserGetLabelDsc("Remission_RemissionFullDsc", lLabel)) Then lLabel = XperiosLanguage.GetLanguageString("RemissionFullDsc", "Remission Full")
-            Return lLabel
-        End Get
-    End Property
 
-    Public ReadOnly Property Remission_RemissionFullDsc_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Remission_RemissionFullDsc")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Contextual
-                    Select Case ViewMode
-                        ' Same rule as the short description: a Nothing value from a missing
-                        ' lookup counts as "" and is hidden in Form mode.
-                        Case TortenixCoreEnums.ViewModeEnum.Form : If (Remission_RemissionFullDsc = "") Then Return False Else Return True
-                        Case Else : Return True
-                    End Select
-                Case Else : Return False
-            End Select
-        End Get
-    End Property
 #End Region
 
 End Class

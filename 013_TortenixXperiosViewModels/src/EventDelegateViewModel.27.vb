@@ -1,5 +1,4 @@
 Partial Public Class EventDelegateViewModel
-    Inherits PupilActivityViewModel
 
     ''' <summary>
     ''' Finds the subsidy record for the Subsidy key and keeps it in m_Subsidy_SubsidyLK, so

@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class EventDelegateViewModel
-    Inherits PupilActivityViewModel
 
     Public Overrides Async Function UpdateToSyncAsync() As Task(Of ServerReplyContext)
 
@@ -143,59 +142,7 @@ Partial Public Class EventDelegateViewModel
 
     End Function
 
-    Public Shared Async Function LoadLookupsAsync() As Task(Of Boolean)
 
-        ' Base lookups load first; the flag below is set only after they finish.
-        Await PupilActivityViewModel.LoadLookupsAsync()
-
-        ' ##############################################################################################
-        ' LoadLookupsAsync
-        ' ##############################################################################################
-
-        EventDelegateViewModel.LookupsLoaded = True
-
-        ' This always returns True.
-        Return True
-
-    End Function
-
-    Public Overridable Async Function EnsureBooker_ContactLKLoadedAsync() As Task
-
-        Dim bContactCodeChanged As Boolean
-        Dim oSLMRC As ServerLKModelReplyContext(Of LKContactModel)
-
-        ' The cached lookup is reused only while its ID still matches Booker.
-        If Not (Me.m_Booker_ContactLK Is Nothing) Then
-            bContactCodeChanged = (Not (Me.m_Booker_ContactLK.ID = Me.Booker))
-            If (bContactCodeChanged) Then
-                ' The cache is cleared before the fetch, so a failed lookup leaves it Nothing and
-                ' the next call retries.
-                Me.m_Booker_ContactLK = Nothing
-
-            Else
-                Return
-
-            End If
-
-        End If
-
-        Dim oContactProxy As New ContactProxy(Me.UseMaster, False)
-        oSLMRC = Await oContactProxy.ContactLookupItemAsync(Booker.Value)
-        If Not (oSLMRC.Success) Then
-            ' On failure no property change is raised and the cache stays empty.
-            DisplayErrorMessage("Lookup Contact",
-                                oSLMRC.ErrorContext,
-                                Nothing)
-        Else
-            Me.m_Booker_ContactLK = New LKContactViewModel With {
-                .LKContactModel = oSLMRC.Model
-            }
-            RaisePropertyChanged("Booker_ContactLK")
-            RaisePropertyChanged("Booker_DisplayName")
-            LookupPopulated("Booker_ContactLK")
-        End If
-
-    End Function
 
     Public Async Function EnsureDebtor_DebtorLKLoadedAsync() As Task
 
@@ -203,16 +150,6 @@ Partial Public Class EventDelegateViewModel
 
     End Function
 
-    Public Async Function EnsureInvoiceTransID_DLInvoiceLKLoadedAsync() As Task
 
-        Await MyBase.EnsureInvoiceTransID_DLInvoiceLKLoadedAsync()
-
-    End Function
-
-    Public Async Function EnsureDepositInvoiceTransID_DLInvoiceLKLoadedAsync() As Task
-
-        Await MyBase.EnsureDepositInvoiceTransID_DLInvoiceLKLoadedAsync()
-
-    End Function
 
 End Class

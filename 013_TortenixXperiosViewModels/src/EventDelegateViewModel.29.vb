@@ -8,8 +8,7 @@ Imports Tortenix.Xperios.Models.EventDelegate
 Imports Zendevio.Models
 Imports Zendevio.ViewModels
 
-Public Class EventDelegateViewModel
-    Inherits PupilActivityViewModel
+Public Partial Class EventDelegateViewModel
 
 #Region "Journal Handlings"
 

@@ -5,47 +5,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class EventDelegateViewModel
-    Inherits PupilActivityViewModel
-    '==================================================================================================
-    '==    Attributes generated from : DelegateType3Qty
-    '==================================================================================================
-    Public Overrides Property DelegateType3Qty As Integer
-        Set(value As Integer)
-            ' With no ItemModel the write is dropped silently: no value is stored, no events fire
-            ' and no modified flags are set. The getter then falls back to the
-            ' LKEventDelegateViewModel value or 0, so the assigned value does not read back.
-            If ItemModel Is Nothing Then Exit Property
-            ' Captured before ChangePropertyValue, so PropertyModified receives the value as it
-            ' stood before this assignment.
-            Dim oldVal As Integer = ItemModel.DelegateType3Qty
-            ' The change event fires only when ChangePropertyValue reports a change.
-            If ChangePropertyValue(ItemModel.DelegateType3Qty, value, "DelegateType3Qty") Then RaisePropertyChanged("DelegateType3Qty")
-            ' The steps from here run on every call, even when the new value equals the old one.
-            ' Assigning the current value still marks the model and this view model as modified,
-            ' marks the parent collection when attached, and records a PropertyModified entry.
-            CType(ItemModel, BaseModel).MarkAsModified()
-            ' ParentCollection is touched only while Attached.
-            If Attached Then ParentCollection.Modified = True
-            Me.Modified = True
-            PropertyModified(Of Integer)("DelegateType3Qty", oldVal, True)
-        End Set
-        Get
-            ' Precedence is design mode, then ItemModel, then the LKEventDelegateViewModel lookup,
-            ' then 0. The fixed design-mode value of 1 is non-zero, so the field also stays
-            ' visible under the Browse rule.
-            If Bootstrapper.IsDesignMode Then
-                Return 1
-            ElseIf ItemModel IsNot Nothing Then
-                Return ItemModel.DelegateType3Qty
-            ElseIf LKEventDelegateViewModel IsNot Nothing Then
-                ' The lookup key is the property name as a string literal, so it does not follow a
-                ' rename of the property.
-                Return LKEventDelegateViewModel.GetValue(Of Integer)("DelegateType3Qty")
-            Else
-                Return 0
-            End If
-        End Get
-    End Property
     Public Overrides ReadOnly Property DelegateType3Qty_Label As String
         Get
             Dim Result As String = ""

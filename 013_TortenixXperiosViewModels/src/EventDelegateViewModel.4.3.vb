@@ -2,7 +2,6 @@ Imports Tortenix.Core
 Imports Tortenix.Core.ViewModels
 
 Partial Public Class EventDelegateViewModel
-  Inherits PupilActivityViewModel
 
 #Region "Public Properties"
   ''' <summary>
@@ -979,36 +978,6 @@ Partial Public Class EventDelegateViewModel
 #End Region
 
 #Region "Properties"
-  ''' <summary>
-  ''' Gets the date the Attendance periods expire. If no date is set, the Activity is ongoing.
-  ''' </summary>
-  ''' <value>Date value or 'Not Set'</value>
-  <Tortenix.Core.VSEditor("tblEventDelegate", "FinishDate")>
-  <CreateProperty(PropertyType.DateTime, EditorEnums.DateTimeEditor)>
-  <Tortenix.Core.NotMapped>
-  Public Overrides ReadOnly Property FinishDate As Date?
-    Get
-      If Core.ViewModels.Bootstrapper.IsDesignMode Then
-        ' Sample value shown only in design mode.
-        Return CDate("01-Jan-2000")
-      Else
-        If Not (ItemModel Is Nothing) Then
-          ' As with DiscountCodeID, a record with no FinishDate falls off the end of the Get and
-          ' yields Nothing. Only a missing ItemModel sends the read to the lookup view model.
-          If ItemModel.FinishDate.HasValue Then
-            Return ItemModel.FinishDate
-          End If
-        Else
-          If Not (LKEventDelegateViewModel Is Nothing) Then
-            Dim R = LKEventDelegateViewModel.GetValue(Of Date?)("FinishDate")
-            Return R
-          Else
-            Return Nothing
-          End If
-        End If
-      End If
-    End Get
-  End Property
 
 #End Region
 

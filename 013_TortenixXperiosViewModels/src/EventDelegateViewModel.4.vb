@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public Class EventDelegateViewModel
-    Inherits PupilActivityViewModel
 
 #Region "Booker/Contact"
 

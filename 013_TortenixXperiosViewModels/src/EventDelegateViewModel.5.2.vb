@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Shared.ViewModels
 Imports Tortenix.Xperios.Models
 
 Partial Public Class EventDelegateViewModel
-    Inherits PupilActivityViewModel
 
 #Region "FinishDate Extensions"
     Public Overrides Property FinishDate As Date?
@@ -547,45 +546,9 @@ Partial Public Class EventDelegateViewModel
 #End Region
 
 #Region "LeadDelegateQty Extensions"
-    Public Overrides Property LeadDelegateQty As Integer
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return 1
-            ElseIf ItemModel IsNot Nothing Then
-                Return ItemModel.LeadDelegateQty
-            ElseIf Me.LKEventDelegateViewModel IsNot Nothing Then
-                Return Me.LKEventDelegateViewModel.GetValue(Of Integer)(NameOf(LeadDelegateQty))
-            End If
-            ' With no ItemModel and no lookup view model, the quantity reads as 0.
-            Return CInt(0)
-        End Get
-        Set(value As Integer)
-            If ItemModel IsNot Nothing Then
-                Dim currentLeadDelegateQty = ItemModel.LeadDelegateQty
-                If ChangePropertyValue(ItemModel.LeadDelegateQty, value, NameOf(LeadDelegateQty)) Then
-                    RaisePropertyChanged(NameOf(LeadDelegateQty))
-                End If
-                ItemModel.MarkAsModified()
-                If Me.Attached Then
-                    Me.ParentCollection.Modified = True
-                End If
-                Me.Modified = True
-                PropertyModified(NameOf(LeadDelegateQty), currentLeadDelegateQty, True)
-            End If
-        End Set
-    End Property
 
 #Region "UserDefined Extensions LeadDelegateQty"
 
-    Public Overrides ReadOnly Property LeadDelegateQty_Label As String
-        Get
-            Dim lDsc As String = ""
-            If Not (UserGetLabelDsc("LeadDelegateQty", lDsc)) Then
-                lDsc = XperiosLanguage.GetLanguageString("LeadDelegateQty", "Lead Delegate Qty")
-            End If
-            Return lDsc
-        End Get
-    End Property
 
     Public Overrides ReadOnly Property LeadDelegateQty_Visible As Boolean
         Get
@@ -612,67 +575,13 @@ Partial Public Class EventDelegateViewModel
         End Get
     End Property
 
-    Public Overrides ReadOnly Property LeadDelegateQty_ToolTip As String
-        Get
-            Dim lDsc As String = UserDefinedToolTip("LeadDelegateQty")
-            If lDsc = "" Then
-                ' The default tooltip treats this quantity as a yes/no flag, 1 or 0. A
-                ' user-defined tooltip replaces it, and so does a language string under the key
-                ' "LeadDelegateQty_ToolTip".
-                lDsc = XperiosLanguage.GetLanguageString("LeadDelegateQty_ToolTip", "Set to 1 if Yes else set to 0")
-            End If
-            Return lDsc
-        End Get
-    End Property
 #End Region
 #End Region
 
 #Region "LeaveReason Extensions"
-    Public Overrides Property LeaveReason As Guid?
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            ElseIf ItemModel IsNot Nothing Then
-                If ItemModel.LeaveReason Is Nothing Then
-                    Return Nothing
-                Else
-                    Return ItemModel.LeaveReason
-                End If
-            ElseIf Me.LKEventDelegateViewModel IsNot Nothing Then
-                Return Me.LKEventDelegateViewModel.GetValue(Of Guid?)(NameOf(LeaveReason))
-            End If
-        End Get
-        Set(value As Guid?)
-            If ItemModel IsNot Nothing Then
-                Dim currentLeaveReason = ItemModel.LeaveReason
-                ' The old key is read before the write, so PropertyModified gets the previous
-                ' reason.
-                If ChangePropertyValue(ItemModel.LeaveReason, value, NameOf(LeaveReason)) Then
-                    RaisePropertyChanged(NameOf(LeaveReason))
-                    RaisePropertyChanged(NameOf(LeaveReason_Visible))
-                    RaisePropertyChanged(NameOf(Me.LeaveReason_LeaveReasonLK))
-                End If
-                ItemModel.MarkAsModified()
-                If Me.Attached Then
-                    Me.ParentCollection.Modified = True
-                End If
-                Me.Modified = True
-                PropertyModified(NameOf(LeaveReason), currentLeaveReason, True)
-            End If
-        End Set
-    End Property
 
 #Region "UserDefined Extensions LeaveReason"
 
-    Public Overrides ReadOnly Property LeaveReason_Label As String
-        Get
-            Dim lDsc As String = ""
-            If Not (UserGetLabelDsc("LeaveReason", lDsc)) Then
-                lDsc = XperiosLanguage.GetLanguageString("LeaveReason", "Leave Reason")
-            End If
-            Return lDsc
-        End Get
-    End Property
 
     Public Overrides Property LeaveReason_IsChecked() As Boolean
         Get
@@ -726,33 +635,9 @@ Partial Public Class EventDelegateViewModel
         End Get
     End Property
 
-    Public Overrides ReadOnly Property LeaveReason_ToolTip As String
-        Get
-            Dim lDsc As String = UserDefinedToolTip("LeaveReason")
-            If lDsc = "" Then
-                lDsc = ""
-            End If
-            Return lDsc
-        End Get
-    End Property
 #End Region
 #End Region
 
 #Region "LeaveReasonInfo Extensions"
-    Public Overrides Property LeaveReasonInfo As String
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return "(LeaveReasonInfo Value)"
-            ElseIf ItemModel IsNot Nothing Then
-                ' The same source order as the other fields applies: design sample, then
-                ' ItemModel, then LKEventDelegateViewModel.
-                Return ItemModel.LeaveReasonInfo
-            ElseIf Me.LKEventDelegateViewModel IsNot Nothing Then
-                Return Me.LKEventDelegateViewModel.GetValue(Of String)(NameOf(LeaveReasonInfo))
-            End If
-        End Get
-        Set(value As String)
-        End Set
-    End Property
 #End Region
 End Class 'EventDelegateViewModel

@@ -2,7 +2,7 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 Imports System.Threading
 
-Partial Public Class EventDelegateViewModel : Inherits PupilActivityViewModel
+Partial Public Class EventDelegateViewModel
 
     ''' <summary>
     ''' Each booker detail here is read through Booker_ContactLK and comes with companion _Label,

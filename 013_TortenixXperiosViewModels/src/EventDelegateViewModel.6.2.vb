@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Shared.ViewModels
 
 
 Partial Public Class EventDelegateViewModel
-  Inherits PupilActivityViewModel
 
 #Region " Fields "
 
@@ -15,53 +14,7 @@ Partial Public Class EventDelegateViewModel
 
 #Region " LeaveReasonInfo "
 
-  ''' <summary>
-  ''' Every field below follows one pattern. The getter tries design mode, then ItemModel, then
-  ''' LKEventDelegateViewModel, and returns Nothing when neither exists. The setter does nothing
-  ''' without an ItemModel. String setters also ignore Nothing, so a text field is cleared by
-  ''' assigning "", not Nothing.
-  ''' </summary>
-  Public Overrides Property LeaveReasonInfo As String
-    Set(value As String)
-      If value Is Nothing Then Exit Property
-      If ItemModel Is Nothing Then Exit Property
-      ' The old value must be read before ChangePropertyValue overwrites the model. That lets
-      ' PropertyModified below receive the prior value. If this line moved after the change, the
-      ' new value would be recorded as both old and new.
-      Dim lvarOIR = ItemModel.LeaveReasonInfo
-      ' PropertyChanged is raised only when ChangePropertyValue reports a change. The modified
-      ' flags and the change record below run on every assignment, including one that repeats the
-      ' current value.
-      If ChangePropertyValue(ItemModel.LeaveReasonInfo, value, NameOf(LeaveReasonInfo)) Then
-        RaisePropertyChanged(NameOf(LeaveReasonInfo))
-      End If
-      ItemModel.MarkAsModified()
-      ' The parent collection is flagged only while attached. A detached item still marks itself
-      ' and its model.
-      If Me.Attached Then ParentCollection.Modified = True
-      Me.Modified = True
-      Me.PropertyModified(NameOf(LeaveReasonInfo), lvarOIR, True)
-    End Set
-    Get
-      ' This placeholder text for the designer is returned before ItemModel is read.
-      If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return "(LeaveReasonInfo Value)"
-      If ItemModel IsNot Nothing Then Return ItemModel.LeaveReasonInfo
-      If LKEventDelegateViewModel IsNot Nothing Then Return LKEventDelegateViewModel.GetValue(Of String)(NameOf(LeaveReasonInfo))
-      Return Nothing
-    End Get
-  End Property
 
-  Public Overrides ReadOnly Property LeaveReasonInfo_Label As String
-    Get
-      Dim lvarDsc As String = ""
-      ' A user-defined label takes priority. Otherwise the label is the language string keyed by
-      ' the property name, with the English text as its default.
-      If UserGetLabelDsc(NameOf(LeaveReasonInfo), lvarDsc) = False Then
-        lvarDsc = XperiosLanguage.GetLanguageString(NameOf(LeaveReasonInfo),"Leave Reason Info")
-      End If
-      Return lvarDsc
-    End Get
-  End Property
 
   Public Overrides ReadOnly Property LeaveReasonInfo_Visible() As Boolean
     Get
@@ -84,15 +37,6 @@ Partial Public Class EventDelegateViewModel
     End Get
   End Property
 
-  Public Overrides ReadOnly Property LeaveReasonInfo_ToolTip As String
-    Get
-      Dim lvarTT As String = UserDefinedToolTip(NameOf(LeaveReasonInfo))
-      ' In VB, Nothing = "" is True, so this turns a Nothing tooltip into "". The property
-      ' therefore never returns Nothing.
-      If lvarTT = "" Then lvarTT = ""
-      Return lvarTT
-    End Get
-  End Property
 
 #End Region
 
@@ -110,39 +54,7 @@ Partial Public Class EventDelegateViewModel
     End Get
   End Property
 
-  Public Overrides Property LeaveRequestDate() As DateTime?
-    Set(value As DateTime?)
-      If ItemModel Is Nothing Then Exit Property
-      Dim lvarOIR = ItemModel.LeaveRequestDate
-      If ChangePropertyValue(ItemModel.LeaveRequestDate, value, NameOf(LeaveRequestDate)) Then
-        RaisePropertyChanged(NameOf(LeaveRequestDate))
-        RaisePropertyChanged(NameOf(LeaveRequestDate_Formatted))
-        ' In View mode, visibility depends on whether a date is set, so it is refreshed together
-        ' with the value.
-        RaisePropertyChanged(NameOf(LeaveRequestDate_Visible))
-      End If
-      ItemModel.MarkAsModified()
-      If Me.Attached Then ParentCollection.Modified = True
-      Me.Modified = True
-      Me.PropertyModified(NameOf(LeaveRequestDate), lvarOIR, True)
-    End Set
-    Get
-      If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return CDate("01-Jan-2000")
-      If ItemModel IsNot Nothing Then Return ItemModel.LeaveRequestDate
-      If LKEventDelegateViewModel IsNot Nothing Then Return LKEventDelegateViewModel.GetValue(Of DateTime?)(NameOf(LeaveRequestDate))
-      Return Nothing
-    End Get
-  End Property
 
-  Public Overrides ReadOnly Property LeaveRequestDate_Label As String
-    Get
-      Dim lvarDsc As String = ""
-      If UserGetLabelDsc(NameOf(LeaveRequestDate), lvarDsc) = False Then
-        lvarDsc = XperiosLanguage.GetLanguageString(NameOf(LeaveRequestDate),"Leave Request Date")
-      End If
-      Return lvarDsc
-    End Get
-  End Property
 
   Public Overrides Property LeaveRequestDate_IsChecked() As Boolean
     Get
@@ -178,50 +90,12 @@ Partial Public Class EventDelegateViewModel
     End Get
   End Property
 
-  Public Overrides ReadOnly Property LeaveRequestDate_ToolTip As String
-    Get
-      Dim lvarTT As String = UserDefinedToolTip(NameOf(LeaveRequestDate))
-      ' Unlike the other fields, this one falls back to a language string when there is no user
-      ' tooltip. The key is "LeaveRequestDate_ToolTip" and the default is "".
-      If lvarTT = "" Then lvarTT = XperiosLanguage.GetLanguageString(NameOf(LeaveRequestDate_ToolTip),"")
-      Return lvarTT
-    End Get
-  End Property
 
 #End Region
 
 #Region " LeaveRequestInfo "
 
-  Public Overrides Property LeaveRequestInfo As String
-    Set(value As String)
-      If value Is Nothing Then Exit Property
-      If ItemModel Is Nothing Then Exit Property
-      Dim lvarOIR = ItemModel.LeaveRequestInfo
-      If ChangePropertyValue(ItemModel.LeaveRequestInfo, value, NameOf(LeaveRequestInfo)) Then
-        RaisePropertyChanged(NameOf(LeaveRequestInfo))
-      End If
-      ItemModel.MarkAsModified()
-      If Me.Attached Then ParentCollection.Modified = True
-      Me.Modified = True
-      Me.PropertyModified(NameOf(LeaveRequestInfo), lvarOIR, True)
-    End Set
-    Get
-      If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return "(LeaveRequestInfo Value)"
-      If ItemModel IsNot Nothing Then Return ItemModel.LeaveRequestInfo
-      If LKEventDelegateViewModel IsNot Nothing Then Return LKEventDelegateViewModel.GetValue(Of String)(NameOf(LeaveRequestInfo))
-      Return Nothing
-    End Get
-  End Property
 
-  Public Overrides ReadOnly Property LeaveRequestInfo_Label As String
-    Get
-      Dim lvarDsc As String = ""
-      If UserGetLabelDsc(NameOf(LeaveRequestInfo), lvarDsc) = False Then
-        lvarDsc = XperiosLanguage.GetLanguageString(NameOf(LeaveRequestInfo),"Leave Request Info")
-      End If
-      Return lvarDsc
-    End Get
-  End Property
 
   Public Overrides ReadOnly Property LeaveRequestInfo_Visible() As Boolean
     Get
@@ -239,13 +113,6 @@ Partial Public Class EventDelegateViewModel
     End Get
   End Property
 
-  Public Overrides ReadOnly Property LeaveRequestInfo_ToolTip As String
-    Get
-      Dim lvarTT As String = UserDefinedToolTip(NameOf(LeaveRequestInfo))
-      If lvarTT = "" Then lvarTT = ""
-      Return lvarTT
-    End Get
-  End Property
 
 #End Region
 
@@ -261,38 +128,7 @@ Partial Public Class EventDelegateViewModel
     End Get
   End Property
 
-  Public Overrides Property MultiDiscount() As Decimal
-    Set(value As Decimal)
-      If ItemModel Is Nothing Then Exit Property
-      Dim lvarOIR = ItemModel.MultiDiscount
-      If ChangePropertyValue(ItemModel.MultiDiscount, value, NameOf(MultiDiscount)) Then
-        RaisePropertyChanged(NameOf(MultiDiscount))
-        RaisePropertyChanged(NameOf(MultiDiscount_Formatted))
-      End If
-      ItemModel.MarkAsModified()
-      If Me.Attached Then ParentCollection.Modified = True
-      Me.Modified = True
-      Me.PropertyModified(NameOf(MultiDiscount), lvarOIR, True)
-    End Set
-    Get
-      If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return CDec(1)
-      If ItemModel IsNot Nothing Then Return ItemModel.MultiDiscount
-      If LKEventDelegateViewModel IsNot Nothing Then Return LKEventDelegateViewModel.GetValue(Of Decimal)(NameOf(MultiDiscount))
-      ' For a Decimal, Return Nothing yields 0. A missing model therefore reads as zero, and the
-      ' View-mode rule hides it.
-      Return Nothing
-    End Get
-  End Property
 
-  Public Overrides ReadOnly Property MultiDiscount_Label As String
-    Get
-      Dim lvarDsc As String = ""
-      If UserGetLabelDsc(NameOf(MultiDiscount), lvarDsc) = False Then
-        lvarDsc = XperiosLanguage.GetLanguageString(NameOf(MultiDiscount),"Multi Discount")
-      End If
-      Return lvarDsc
-    End Get
-  End Property
 
   Public Overrides ReadOnly Property MultiDiscount_Visible() As Boolean
     Get
@@ -312,48 +148,12 @@ Partial Public Class EventDelegateViewModel
     End Get
   End Property
 
-  Public Overrides ReadOnly Property MultiDiscount_ToolTip As String
-    Get
-      Dim lvarTT As String = UserDefinedToolTip(NameOf(MultiDiscount))
-      If lvarTT = "" Then lvarTT = ""
-      Return lvarTT
-    End Get
-  End Property
 
 #End Region
 
 #Region " MultiDiscountType "
 
-  Public Overrides Property MultiDiscountType As String
-    Set(value As String)
-      If value Is Nothing Then Exit Property
-      If ItemModel Is Nothing Then Exit Property
-      Dim lvarOIR = ItemModel.MultiDiscountType
-      If ChangePropertyValue(ItemModel.MultiDiscountType, value, NameOf(MultiDiscountType)) Then
-        RaisePropertyChanged(NameOf(MultiDiscountType))
-      End If
-      ItemModel.MarkAsModified()
-      If Me.Attached Then ParentCollection.Modified = True
-      Me.Modified = True
-      Me.PropertyModified(NameOf(MultiDiscountType), lvarOIR, True)
-    End Set
-    Get
-      If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return "(MultiDiscountType Value)"
-      If ItemModel IsNot Nothing Then Return ItemModel.MultiDiscountType
-      If LKEventDelegateViewModel IsNot Nothing Then Return LKEventDelegateViewModel.GetValue(Of String)(NameOf(MultiDiscountType))
-      Return Nothing
-    End Get
-  End Property
 
-  Public Overrides ReadOnly Property MultiDiscountType_Label As String
-    Get
-      Dim lvarDsc As String = ""
-      If UserGetLabelDsc(NameOf(MultiDiscountType), lvarDsc) = False Then
-        lvarDsc = XperiosLanguage.GetLanguageString(NameOf(MultiDiscountType),"Multi Discount Type")
-      End If
-      Return lvarDsc
-    End Get
-  End Property
 
   Public Overrides ReadOnly Property MultiDiscountType_Visible() As Boolean
     Get
@@ -371,13 +171,6 @@ Partial Public Class EventDelegateViewModel
     End Get
   End Property
 
-  Public Overrides ReadOnly Property MultiDiscountType_ToolTip As String
-    Get
-      Dim lvarTT As String = UserDefinedToolTip(NameOf(MultiDiscountType))
-      If lvarTT = "" Then lvarTT = ""
-      Return lvarTT
-    End Get
-  End Property
 
 #End Region
 
@@ -393,37 +186,7 @@ Partial Public Class EventDelegateViewModel
     End Get
   End Property
 
-  Public Overrides Property MultiDiscountValue() As Single
-    Set(value As Single)
-      If ItemModel Is Nothing Then Exit Property
-      Dim lvarOIR = ItemModel.MultiDiscountValue
-      If ChangePropertyValue(ItemModel.MultiDiscountValue, value, NameOf(MultiDiscountValue)) Then
-        RaisePropertyChanged(NameOf(MultiDiscountValue))
-        RaisePropertyChanged(NameOf(MultiDiscountValue_Formatted))
-      End If
-      ItemModel.MarkAsModified()
-      If Me.Attached Then ParentCollection.Modified = True
-      Me.Modified = True
-      Me.PropertyModified(NameOf(MultiDiscountValue), lvarOIR, True)
-    End Set
-    Get
-      If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return CSng(1)
-      If ItemModel IsNot Nothing Then Return ItemModel.MultiDiscountValue
-      If LKEventDelegateViewModel IsNot Nothing Then Return LKEventDelegateViewModel.GetValue(Of Single)(NameOf(MultiDiscountValue))
-      ' For a Single, Nothing converts to 0.
-      Return Nothing
-    End Get
-  End Property
 
-  Public Overrides ReadOnly Property MultiDiscountValue_Label As String
-    Get
-      Dim lvarDsc As String = ""
-      If UserGetLabelDsc(NameOf(MultiDiscountValue), lvarDsc) = False Then
-        lvarDsc = XperiosLanguage.GetLanguageString(NameOf(MultiDiscountValue),"Multi Discount Value")
-      End If
-      Return lvarDsc
-    End Get
-  End Property
 
   Public Overrides ReadOnly Property MultiDiscountValue_Visible() As Boolean
     Get
@@ -443,48 +206,12 @@ Partial Public Class EventDelegateViewModel
     End Get
   End Property
 
-  Public Overrides ReadOnly Property MultiDiscountValue_ToolTip As String
-    Get
-      Dim lvarTT As String = UserDefinedToolTip(NameOf(MultiDiscountValue))
-      If lvarTT = "" Then lvarTT = ""
-      Return lvarTT
-    End Get
-  End Property
 
 #End Region
 
 #Region " Narrative "
 
-  Public Overrides Property Narrative As String
-    Set(value As String)
-      If value Is Nothing Then Exit Property
-      If ItemModel Is Nothing Then Exit Property
-      Dim lvarOIR = ItemModel.Narrative
-      If ChangePropertyValue(ItemModel.Narrative, value, NameOf(Narrative)) Then
-        RaisePropertyChanged(NameOf(Narrative))
-      End If
-      ItemModel.MarkAsModified()
-      If Me.Attached Then ParentCollection.Modified = True
-      Me.Modified = True
-      Me.PropertyModified(NameOf(Narrative), lvarOIR, True)
-    End Set
-    Get
-      If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return "(Narrative Value)"
-      If ItemModel IsNot Nothing Then Return ItemModel.Narrative
-      If LKEventDelegateViewModel IsNot Nothing Then Return LKEventDelegateViewModel.GetValue(Of String)(NameOf(Narrative))
-      Return Nothing
-    End Get
-  End Property
 
-  Public Overrides ReadOnly Property Narrative_Label As String
-    Get
-      Dim lvarDsc As String = ""
-      If UserGetLabelDsc(NameOf(Narrative), lvarDsc) = False Then
-        lvarDsc = XperiosLanguage.GetLanguageString(NameOf(Narrative),"Narrative")
-      End If
-      Return lvarDsc
-    End Get
-  End Property
 
   Public Overrides ReadOnly Property Narrative_Visible() As Boolean
     Get
@@ -502,13 +229,6 @@ Partial Public Class EventDelegateViewModel
     End Get
   End Property
 
-  Public Overrides ReadOnly Property Narrative_ToolTip As String
-    Get
-      Dim lvarTT As String = UserDefinedToolTip(NameOf(Narrative))
-      If lvarTT = "" Then lvarTT = ""
-      Return lvarTT
-    End Get
-  End Property
 
 #End Region
 
@@ -523,39 +243,7 @@ Partial Public Class EventDelegateViewModel
     End Get
   End Property
 
-  Public Overrides Property OfferDate() As DateTime?
-    Set(value As DateTime?)
-      If ItemModel Is Nothing Then Exit Property
-      Dim lvarOIR = ItemModel.OfferDate
-      ' Changing the date affects both its formatted text and its View-mode visibility, so both
-      ' are refreshed with it.
-      If ChangePropertyValue(ItemModel.OfferDate, value, NameOf(OfferDate)) Then
-        RaisePropertyChanged(NameOf(OfferDate))
-        RaisePropertyChanged(NameOf(OfferDate_Formatted))
-        RaisePropertyChanged(NameOf(OfferDate_Visible))
-      End If
-      ItemModel.MarkAsModified()
-      If Me.Attached Then ParentCollection.Modified = True
-      Me.Modified = True
-      Me.PropertyModified(NameOf(OfferDate), lvarOIR, True)
-    End Set
-    Get
-      If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return CDate("01-Jan-2000")
-      If ItemModel IsNot Nothing Then Return ItemModel.OfferDate
-      If LKEventDelegateViewModel IsNot Nothing Then Return LKEventDelegateViewModel.GetValue(Of DateTime?)(NameOf(OfferDate))
-      Return Nothing
-    End Get
-  End Property
 
-  Public Overrides ReadOnly Property OfferDate_Label As String
-    Get
-      Dim lvarDsc As String = ""
-      If UserGetLabelDsc(NameOf(OfferDate), lvarDsc) = False Then
-        lvarDsc = XperiosLanguage.GetLanguageString(NameOf(OfferDate),"Offer Date")
-      End If
-      Return lvarDsc
-    End Get
-  End Property
 
   Public Overrides Property OfferDate_IsChecked() As Boolean
     Get
@@ -591,29 +279,11 @@ Partial Public Class EventDelegateViewModel
     End Get
   End Property
 
-  Public Overrides ReadOnly Property OfferDate_ToolTip As String
-    Get
-      Dim lvarTT As String = UserDefinedToolTip(NameOf(OfferDate))
-      If lvarTT = "" Then lvarTT = ""
-      Return lvarTT
-    End Get
-  End Property
 
 #End Region
 
 #Region " PupilID "
 
-  ''' <summary>
-  ''' There is no setter, so PupilID is only ever read from the model or the lookup.
-  ''' </summary>
-  Public Overrides ReadOnly Property PupilID() As Guid?
-    Get
-      If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-      If ItemModel IsNot Nothing Then Return ItemModel.PupilID
-      If LKEventDelegateViewModel IsNot Nothing Then Return LKEventDelegateViewModel.GetValue(Of Guid?)(NameOf(PupilID))
-      Return Nothing
-    End Get
-  End Property
 
 #End Region
 

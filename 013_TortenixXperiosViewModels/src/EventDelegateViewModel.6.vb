@@ -2,7 +2,6 @@ Imports System.Threading
 Imports Tortenix.Xperios.Core
 
 Partial Public Class EventDelegateViewModel
-    Inherits PupilActivityViewModel
 
 #Region "DDAccountName Field"
 

@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Client
 Imports System.Linq.Expressions
 #Region "EventDelegateViewModel"
 Partial Public Class EventDelegateViewModel
-    Inherits PupilActivityViewModel
 
 
 #Region "Debtor Fields"

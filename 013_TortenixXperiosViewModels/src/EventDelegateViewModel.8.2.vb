@@ -15,17 +15,9 @@ Imports Tortenix.Core
 Imports Tortenix.Core.ViewModels
 
 Partial Public Class EventDelegateViewModel
-    Inherits PupilActivityViewModel
 
 #Region "Properties"
 
-    Public Overrides ReadOnly Property VATRate_Label As String
-        Get
-            Dim PropertyDsc As String = ""
-            If Not UserGetLabelDsc("VATRate", PropertyDsc) Then PropertyDsc = XperiosLanguage.GetLanguageString("VATRate", "VATRate")
-            Return PropertyDsc
-        End Get
-    End Property
 
     ''' <summary>
     ''' A user-defined visibility rule overrides the default. Hidden returns False, and ReadOnly
@@ -56,15 +48,6 @@ Partial Public Class EventDelegateViewModel
         End Get
     End Property
 
-    Public Overrides ReadOnly Property VATRate_ToolTip As String
-        Get
-            Dim PropertyDsc As String = UserDefinedToolTip("VATRate")
-            ' In Visual Basic, Nothing = "" is True, so this turns a Nothing tooltip into an
-            ' empty string.
-            If PropertyDsc = "" Then PropertyDsc = ""
-            Return PropertyDsc
-        End Get
-    End Property
 
     Public ReadOnly Property VATValue_Formatted As String
         Get
@@ -76,50 +59,7 @@ Partial Public Class EventDelegateViewModel
         End Get
     End Property
 
-    Public Overrides Property VATValue As Decimal
-        Get
-            ' In design mode a fixed 1 is returned so designers show a non-zero, visible
-            ' value.
-            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return 1D
-            If ItemModel IsNot Nothing Then
-                Return ItemModel.VATValue
-            ElseIf LKEventDelegateViewModel IsNot Nothing Then
-                Return LKEventDelegateViewModel.GetValue(Of Decimal)("VATValue")
-            Else
-                ' Nothing for a Decimal is 0D, so an unloaded record reads as zero, and in
-                ' view mode VATValue_Visible then hides the field.
-                Return Nothing
-            End If
-        End Get
-        Set(value As Decimal)
-            ' Without a loaded ItemModel the assignment is dropped, because the lookup view
-            ' model used by the getter is never written.
-            If ItemModel IsNot Nothing Then
-                ' The old value is read before the change call, so PropertyModified receives
-                ' the value from before the edit.
-                Dim OldValue As Decimal = ItemModel.VATValue
-                If ChangePropertyValue(Of Decimal)(ItemModel.VATValue, value, "VATValue") Then
-                    RaisePropertyChanged("VATValue")
-                    RaisePropertyChanged("VATValue_Formatted")
-                End If
-                ' These run even when ChangePropertyValue reports no change, so assigning an
-                ' equal value still marks the model, the collection (when attached) and this
-                ' view model as modified, and still calls PropertyModified.
-                ItemModel.MarkAsModified()
-                If Attached Then ParentCollection.Modified = True
-                Modified = True
-                PropertyModified("VATValue", OldValue, True)
-            End If
-        End Set
-    End Property
 
-    Public Overrides ReadOnly Property VATValue_Label As String
-        Get
-            Dim PropertyDsc As String = ""
-            If Not UserGetLabelDsc("VATValue", PropertyDsc) Then PropertyDsc = XperiosLanguage.GetLanguageString("VATValue", "VATValue")
-            Return PropertyDsc
-        End Get
-    End Property
 
     Public Overrides ReadOnly Property VATValue_Visible As Boolean
         Get
@@ -142,24 +82,9 @@ Partial Public Class EventDelegateViewModel
         End Get
     End Property
 
-    Public Overrides ReadOnly Property VATValue_ToolTip As String
-        Get
-            Dim PropertyDsc As String = UserDefinedToolTip("VATValue")
-            If PropertyDsc = "" Then PropertyDsc = ""
-            Return PropertyDsc
-        End Get
-    End Property
 
 #End Region
 
-    Public ReadOnly Property LKEventDelegateViewModel As LKEventDelegateViewModel
-        Get
-            ' The base lookup view model is narrowed to LKEventDelegateViewModel here. A
-            ' lookup view model of any other type throws InvalidCastException when this is
-            ' read.
-            Return LKViewModel
-        End Get
-    End Property
 
     ''' <summary>
     ''' All state is assigned before the attach and before InitialiseViewModel, so both see the
@@ -178,52 +103,16 @@ Partial Public Class EventDelegateViewModel
         InitialiseViewModel()
     End Sub
 
-    Public Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
-        Return Await MyBase.EnsureItemLoadedAsync(Of EventDelegateModel)
-    End Function
 
-    Public Overrides Async Function GetItemAsync(Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
-        Return Await MyBase.GetItemAsync(Of EventDelegateModel)(IncludeDependantsMask)
-    End Function
 
-    Public Overrides Async Function GetItemAsync(ID As Guid, Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
-        Return Await MyBase.GetItemAsync(Of EventDelegateModel)(ID, IncludeDependantsMask)
-    End Function
 
-    Protected Friend Overloads Async Function GetLinkedTablesAsync() As Task(Of ServerReplyContext)
-        ' The await lets this compile as an Async function. LoadLinkedTables runs
-        ' synchronously and its reply is returned in a completed task.
-        Await Task.CompletedTask
-        Return MyBase.LoadLinkedTables
-    End Function
 
-    Protected Overrides Async Function LoadLinkedTablesAsync() As Task(Of ServerReplyContext)
-        Await Task.CompletedTask
-        Return MyBase.LoadLinkedTables
-    End Function
 
-    Public Overrides Async Function SaveDataAsync() As Task(Of ServerReplyContext)
-        Return Await MyBase.SaveDataAsync(Of EventDelegateModel)
-    End Function
 
-    Public Async Function UpdateLKDataAsync(EventDelegateProxy As EventDelegateProxy) As Task
-    End Function
 
 #Region "Lookups Loading"
 
-    Protected Overrides Sub InitLookupViewModel()
-        ' The lookup view model starts with an empty lookup model. The base class fills it
-        ' when lookups load.
-        Dim LKViewModel = New LKEventDelegateViewModel With {.LKEventDelegateModel = New LKEventDelegateModel}
-        MyBase.LKViewModel = LKViewModel
-    End Sub
 
-    Public Overrides Async Function LoadLookupsAsync() As Task(Of Boolean)
-        ' No lookups beyond those of the base class are loaded for this item.
-        Dim PerformedALookUp As Boolean = Await MyBase.LoadLookupsAsync()
-
-        Return PerformedALookUp
-    End Function
 
 #End Region
 
@@ -303,46 +192,8 @@ Partial Public Class EventDelegateViewModel
         End Get
     End Property
 
-    <VSEditor("tblBursary", "BursaryDsc", MaxLength:=50)>
-    Public ReadOnly Property Bursary1_BursaryDsc As String
-        Get
-            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return "(BursaryDsc Value)"
-            Dim Item = Bursary1_BursaryLK
-            If Item Is Nothing Then Return Nothing
-            Return Item.BursaryDsc
-        End Get
-    End Property
 
-    Public ReadOnly Property Bursary1_BursaryDsc_Label As String
-        Get
-            Dim PropertyDsc As String = ""
-            If Not UserGetLabelDsc("Bursary1_BursaryDsc", PropertyDsc) Then PropertyDsc = XperiosLanguage.GetLanguageString("BursaryDsc", "Bursary")
-            Return PropertyDsc
-        End Get
-    End Property
 
-    Public ReadOnly Property Bursary1_BursaryDsc_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Bursary1_BursaryDsc")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.ReadOnly
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Default
-                    Select Case ViewMode
-                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
-                            ' A bursary that is unset or not found in the lookup yields
-                            ' Nothing, which also equals "", so it is hidden in view mode.
-                            If Bursary1_BursaryDsc = "" Then Return False
-                            Return True
-                        Case Else
-                            Return True
-                    End Select
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
     <VSEditor("tblBursary", "Archive")>
     Public ReadOnly Property Bursary1_Archive As Boolean
@@ -356,33 +207,7 @@ Partial Public Class EventDelegateViewModel
         End Get
     End Property
 
-    Public ReadOnly Property Bursary1_Archive_Label As String
-        Get
-            Dim PropertyDsc As String = ""
-            If Not UserGetLabelDsc("Bursary1_Archive", PropertyDsc) Then PropertyDsc = XperiosLanguage.GetLanguageString("Archive", "Archive")
-            Return PropertyDsc
-        End Get
-    End Property
 
-    Public ReadOnly Property Bursary1_Archive_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Bursary1_Archive")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.ReadOnly
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Default
-                    Select Case ViewMode
-                        ' Archive is a flag, so in default mode it is shown whatever its
-                        ' value, including False.
-                        Case Else
-                            Return True
-                    End Select
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
     Private m_Bursary2_BursaryLK As LKBursaryViewModel
 
@@ -442,44 +267,8 @@ Partial Public Class EventDelegateViewModel
         End Get
     End Property
 
-    <VSEditor("tblBursary", "BursaryDsc", MaxLength:=50)>
-    Public ReadOnly Property Bursary2_BursaryDsc As String
-        Get
-            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return "(BursaryDsc Value)"
-            Dim Item = Bursary2_BursaryLK
-            If Item Is Nothing Then Return Nothing
-            Return Item.BursaryDsc
-        End Get
-    End Property
 
-    Public ReadOnly Property Bursary2_BursaryDsc_Label As String
-        Get
-            Dim PropertyDsc As String = ""
-            If Not UserGetLabelDsc("Bursary2_BursaryDsc", PropertyDsc) Then PropertyDsc = XperiosLanguage.GetLanguageString("BursaryDsc", "Bursary")
-            Return PropertyDsc
-        End Get
-    End Property
 
-    Public ReadOnly Property Bursary2_BursaryDsc_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Bursary2_BursaryDsc")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.ReadOnly
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Default
-                    Select Case ViewMode
-                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
-                            If Bursary2_BursaryDsc = "" Then Return False
-                            Return True
-                        Case Else
-                            Return True
-                    End Select
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
     <VSEditor("tblBursary", "Archive")>
     Public ReadOnly Property Bursary2_Archive As Boolean
@@ -491,39 +280,12 @@ Partial Public Class EventDelegateViewModel
         End Get
     End Property
 
-    Public ReadOnly Property Bursary2_Archive_Label As String
-        Get
-            Dim PropertyDsc As String = ""
-            If Not UserGetLabelDsc("Bursary2_Archive", PropertyDsc) Then PropertyDsc = XperiosLanguage.GetLanguageString("Archive", "Archive")
-            Return PropertyDsc
-        End Get
-    End Property
 
-    Public ReadOnly Property Bursary2_Archive_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Bursary2_Archive")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.ReadOnly
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Default
-                    Select Case ViewMode
-                        Case Else
-                            Return True
-                    End Select
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
 #End Region
 
 #Region "Lookup Handlers: Contact"
 
-    Public Async Function EnsureBooker_ContactLKLoadedAsync() As Task
-        Await MyBase.EnsureLookupLoadedAsync("Booker")
-    End Function
 
     Private m_Booker_ContactLK As LKContactViewModel
 
@@ -565,93 +327,12 @@ Partial Public Class EventDelegateViewModel
         End Get
     End Property
 
-    <VSEditor("tblContact", "ContactName", MaxLength:=100)>
-    Public ReadOnly Property Booker_ContactName As String
-        Get
-            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return "(ContactName Value)"
-            Dim Item = Booker_ContactLK
-            If Item Is Nothing Then Return Nothing
-            Return Item.ContactName
-        End Get
-    End Property
 
-    Public ReadOnly Property Booker_ContactName_Label As String
-        Get
-            Dim PropertyDsc As String = ""
-            If Not UserGetLabelDsc("Booker_ContactName", PropertyDsc) Then PropertyDsc = XperiosLanguage.GetLanguageString("ContactName", "Contact Name")
-            Return PropertyDsc
-        End Get
-    End Property
 
-    Public ReadOnly Property Booker_ContactName_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Booker_ContactName")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.ReadOnly
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Default
-                    Select Case ViewMode
-                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
-                            ' While the contact is still loading, ContactName is Nothing, so
-                            ' the field is hidden in view mode until the load completes.
-                            If Booker_ContactName = "" Then Return False
-                            Return True
-                        Case Else
-                            Return True
-                    End Select
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
-    <VSEditor("tblContact", "Individual")>
-    Public ReadOnly Property Booker_Individual As Boolean
-        Get
-            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return False
-            Dim Item = Booker_ContactLK
-            ' False is returned until the contact lookup is loaded.
-            If Item Is Nothing Then Return False
-            Return Item.Individual
-        End Get
-    End Property
 
-    Public ReadOnly Property Booker_Individual_Label As String
-        Get
-            Dim PropertyDsc As String = ""
-            If Not UserGetLabelDsc("Booker_Individual", PropertyDsc) Then PropertyDsc = XperiosLanguage.GetLanguageString("Individual", "Individual")
-            Return PropertyDsc
-        End Get
-    End Property
 
-    Public ReadOnly Property Booker_Individual_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Booker_Individual")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.ReadOnly
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Default
-                    Select Case ViewMode
-                        Case Else
-                            Return True
-                    End Select
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
-    <VSEditor("tblContact", "Title", MaxLength:=10)>
-    Public ReadOnly Property Booker_Title As String
-        Get
-            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return "(Title Value)"
-            Dim Item = Booker_ContactLK
-            If Item Is Nothing Then Return Nothing
-            Return Item.Title
-        End Get
-    End Property
 
 #End Region 'Contact
 

@@ -8,7 +8,6 @@ Imports Tortenix.Xperios.Client
 Imports Tortenix.Xperios.Models
 
 Partial Public Class EventDelegateViewModel
-    Inherits PupilActivityViewModel
 #If ModelTarget Then
 #Else
 

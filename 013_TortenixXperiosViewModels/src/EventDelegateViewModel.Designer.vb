@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class EventDelegateViewModel
-    Inherits PupilActivityViewModel
 
 #Region "overrides"
 
@@ -89,14 +88,6 @@ Partial Public Class EventDelegateViewModel
     End Function
 
 
-    Public Overloads Async Function LoadLookupsAsync() As Task(Of Boolean)
-
-        Await MyBase.LoadLookupsAsync()
-
-        LookupsLoaded = True
-
-        Return True
-    End Function
 
 
 #End Region
@@ -104,22 +95,13 @@ Partial Public Class EventDelegateViewModel
     Public Overrides Async Function EnsureInvoiceTransID_DLInvoiceLKLoadedAsync() As Task
         Await MyBase.EnsureInvoiceTransID_DLInvoiceLKLoadedAsync()
     End Function
-    Public Overrides Async Function EnsureDepositInvoiceTransID_DLInvoiceLKLoadedAsync() As Task
-        Await MyBase.EnsureDepositInvoiceTransID_DLInvoiceLKLoadedAsync()
-    End Function
 
 
     Public Overridable Async Function EnsurePupilID_PupilLKLoadedAsync() As Task
         Await MyBase.EnsurePupilID_PupilLKLoadedAsync()
     End Function
 
-    Public Overridable Async Function EnsureBooker_ContactLKLoadedAsync() As Task
-        Await MyBase.EnsureBooker_ContactLKLoadedAsync()
-    End Function
 
-    Public Async Function EnsureDebtor_DebtorLKLoadedAsync() As Task
-        Await MyBase.EnsureDebtor_DebtorLKLoadedAsync()
-    End Function
 
 
 End Class

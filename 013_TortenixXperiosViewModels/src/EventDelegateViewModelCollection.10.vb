@@ -4,8 +4,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class EventDelegateViewModelCollection
-    Inherits PupilActivityViewModelCollectionBase(Of EventDelegateViewModelCollection,
-                                                     EventDelegateViewModel, EventDelegateModel)
 
 #Region "Initialise Lookups of EventDelegateList by ????"
 

@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class EventDelegateViewModelCollection
-    Inherits ModelViewModelCollection(Of EventDelegateViewModel, EventDelegateModel, Guid)
 
 #Region "Loading"
 

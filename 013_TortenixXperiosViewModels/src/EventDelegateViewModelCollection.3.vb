@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class EventDelegateViewModelCollection
-    Inherits BaseViewModelCollection(Of EventDelegateModel)
 
 #Region "Get Methods"
 

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class EventDelegateViewModelCollection
-    Inherits BaseViewModelCollection(Of EventDelegateModel)
     ''' <summary>
     ''' Fetches delegates for the interest source through a new proxy on each call, honouring
     ''' UseMaster. The server reply is returned so the caller can inspect it.

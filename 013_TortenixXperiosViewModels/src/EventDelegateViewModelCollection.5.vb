@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Models
 
 Partial Public Class EventDelegateViewModelCollection
-    Inherits ViewModelCollectionBase(Of EventDelegateModel)
 
 
     Public Async Function GetItemsByRemissionAsync(ByVal Remission As Guid, Optional ClearList As Boolean = False) As Task(Of Core.ServerModelListReplyContext(Of EventDelegateModel))

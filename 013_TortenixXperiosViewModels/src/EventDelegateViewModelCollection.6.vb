@@ -13,7 +13,6 @@ Imports Tortenix.Xperios.Models
 #Region " Collection Events "
 
 Partial Public Class EventDelegateViewModelCollection
-    Inherits CollectionBaseViewModel
 
 #Region " Collection Dependant List Load - this code triggers when a list item is selected "
 

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class EventDelegateViewModelCollection
-  Inherits ViewModelCollectionBase
 
   Public Async Function GetLookupByDiscountCodeIDAsync(ByVal DiscountCodeID As Guid, Optional ByVal ClearList As Boolean = True) As Task(Of ServerReplyContext)
     ' The list is cleared before the fetch, so when ClearList is true a failed lookup still leaves

@@ -5,7 +5,6 @@ Imports System.Runtime.CompilerServices
 Imports System.ComponentModel
 
 Partial Public Class EventDelegateViewModelCollection
-    Inherits ViewModelCollection(Of EventDelegateViewModel)
 
 #Region "User Defined Field Captions"
     ''' <summary>

@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class EventViewModel
-    Inherits RecordCardBaseViewModel(Of Models.EventModel)
     Implements IPupilActivityParentViewModel, IActivityServiceViewModel
 
 

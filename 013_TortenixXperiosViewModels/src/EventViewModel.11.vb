@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class EventViewModel
-    Inherits RecordCardBaseViewModel(Of EventModel)
     Implements IPupilActivityParentViewModel
     Implements IActivityServiceViewModel
 

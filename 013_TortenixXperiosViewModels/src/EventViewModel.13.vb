@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class EventViewModel
-    Inherits RecordCardBaseViewModel(Of EventModel)
     Implements IPupilActivityParentViewModel, IActivityServiceViewModel
 
 #Region "Properties"

@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Core
 
 Partial Public Class EventViewModel
-    Inherits RecordCardBaseViewModel(Of EventModel)
     Implements IPupilActivityParentViewModel, IActivityServiceViewModel
 
 #Region "tblTeacher"

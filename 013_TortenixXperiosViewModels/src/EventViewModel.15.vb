@@ -8,7 +8,6 @@ Imports SkiaSharp
 Imports System.Diagnostics.CodeAnalysis
 
 Partial Public Class EventViewModel
-    Inherits RecordCardBaseViewModel(Of EventModel)
     Implements IPupilActivityParentViewModel
     Implements IActivityServiceViewModel
 

@@ -11,7 +11,6 @@ Imports Tortenix.Xperios.Models.XperiosEnums
 Imports System.ComponentModel
 
 Partial Public Class EventViewModel
-    Inherits RecordCardBaseViewModel(Of Models.EventModel)
     Implements IPupilActivityParentViewModel
     Implements IActivityServiceViewModel
 

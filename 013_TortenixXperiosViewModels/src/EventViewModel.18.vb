@@ -8,7 +8,6 @@ Imports Tortenix.Xperios.DataProxy
 
 
 Partial Public Class EventViewModel
-  Inherits RecordCardBaseViewModel(Of EventModel)
   Implements IPupilActivityParentViewModel, IActivityServiceViewModel
 
 #Region "Properties"

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Core.DataEnums
 Imports Tortenix.Xperios.Models
 
 Partial Public Class EventViewModel
-    Inherits RecordCardBaseViewModel(Of EventModel)
     Implements IPupilActivityParentViewModel, IActivityServiceViewModel
 
 #Region "Public Methods"

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Core
 
 Partial Public Class EventViewModel
-    Inherits RecordCardBaseViewModel(Of EventModel) : Implements IPupilActivityParentViewModel, IActivityServiceViewModel
 
     Public Async Function UpdateLKDataAsync(EventProxy As EventProxy) As Task
         ' Added-or-modified is checked before deleted, so a record flagged both ways is sent as an

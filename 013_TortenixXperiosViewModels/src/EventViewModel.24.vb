@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class EventViewModel
-    Inherits RecordCardBaseViewModel(Of EventModel)
     Implements IPupilActivityParentViewModel
     Implements IActivityServiceViewModel
 

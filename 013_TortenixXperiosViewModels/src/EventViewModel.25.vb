@@ -7,7 +7,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class EventViewModel
-  Inherits RecordCardBaseViewModel(Of Tortenix.Xperios.Models.EventModel)
   Implements IPupilActivityParentViewModel
   Implements IActivityServiceViewModel
 

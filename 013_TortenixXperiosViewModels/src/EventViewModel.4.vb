@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class EventViewModel
-    Inherits RecordCardBaseViewModel(Of EventModel)
 	Implements IPupilActivityParentViewModel
 	Implements IActivityServiceViewModel
 

@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public Class EventViewModel
-    Inherits RecordCardBaseViewModel(Of Models.EventModel)
     Implements IPupilActivityParentViewModel
     Implements IActivityServiceViewModel
 

@@ -11,7 +11,7 @@ Imports LKPupilViewModel = Tortenix.Xperios.ViewModels.LinkedData.LKPupilViewMod
 Imports LKPupilActivityViewModel = Tortenix.Xperios.ViewModels.LinkedData.LKPupilActivityViewModel
 Imports LKTeacherViewModel = Tortenix.Xperios.ViewModels.LinkedData.LKTeacherViewModel
 
-Partial Public Class EventViewModel : Inherits RecordCardBaseViewModel(Of EventModel)
+Partial Public Class EventViewModel
     Implements IPupilActivityParentViewModel, IActivityServiceViewModel
 
     ''' <summary>

@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public Class ExamRecordViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' Each field of the exam record appears as a value getter with a design-mode placeholder, a

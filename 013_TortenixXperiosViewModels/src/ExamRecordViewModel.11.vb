@@ -7,7 +7,6 @@ Imports System.Runtime.CompilerServices
 Imports System.ComponentModel
 
 Partial Public Class ExamRecordViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "View Model Scalar Fields"
 

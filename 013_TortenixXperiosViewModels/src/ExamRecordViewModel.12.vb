@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Models
 Imports System.ComponentModel
 
 Partial Public Class ExamRecordViewModel
-    Inherits Tortenix.Xperios.ViewModels.ListModifyItemBaseViewModel
 
 #Region " DataField(s) & Navigation Properties "
 

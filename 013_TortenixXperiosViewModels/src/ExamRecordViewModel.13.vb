@@ -7,7 +7,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class ExamRecordViewModel
-    Inherits Tortenix.Xperios.ViewModels.ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' Each field here has a read-only value taken from a linked pupil, subject or teacher record.

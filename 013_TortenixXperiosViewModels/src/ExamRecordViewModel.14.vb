@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Core.ViewModelToolkit
 Partial Public Class ExamRecordViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' TeacherQualification

@@ -1,5 +1,4 @@
 Partial Public Class ExamRecordViewModel
-    Inherits ListModifyItemBaseViewModel
 #Region "UserCodeCheck booleans"
 
     ''' <summary>

@@ -14,7 +14,6 @@ Imports VelneNor.SDKcore
 #End Region
 
 Partial Public Class ExamRecordViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region " TuitionApplicant Table Properties "
 

@@ -5,7 +5,6 @@ Imports System.Runtime.InteropServices
 Imports Tortenix.Xperios.IO.Core
 
 Partial Public Class ExamRecordViewModel
-    Inherits ListModifyItemBaseViewModel
 
 
 #Region "LKTuitionApplicant"

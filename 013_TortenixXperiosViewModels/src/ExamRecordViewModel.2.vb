@@ -1,5 +1,4 @@
 Partial Public Class ExamRecordViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' Property Edit Hooks for Property: GroupMemberID

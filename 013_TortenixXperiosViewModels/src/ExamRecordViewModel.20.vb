@@ -3,7 +3,6 @@ Imports System.ComponentModel.DataAnnotations.Schema
 Imports Tortenix.Xperios.DAL.Main
 Imports Tortenix.Xperios.Core
 Partial Public Class ExamRecordViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "Navigation"
 

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ExamRecordViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' Every _Visible property here decides in the same order. The user-code hook wins when it

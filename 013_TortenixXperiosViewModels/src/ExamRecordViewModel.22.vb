@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.Models
 
 
 Partial Public Class ExamRecordViewModel
-    Inherits ListModifyItemBaseViewModel
 
     Public Overrides Async Function GetItemAsync(ID As Guid, Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
         Me.IncludeDependantsMask = IncludeDependantsMask

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 Partial Public Class ExamRecordViewModel
-    Inherits Tortenix.Xperios.Core.ListModifyItemBaseViewModel
 
 #Region "View Bindings"
 

@@ -5,7 +5,6 @@ Imports System.Xml.Serialization
 Imports Tortenix.Xperios.Core
 
 Partial Public Class ExamRecordViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ' *********************** PRAGMA generated code 
 

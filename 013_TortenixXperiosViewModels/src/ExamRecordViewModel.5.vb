@@ -8,7 +8,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ExamRecordViewModel
-  Inherits ListModifyItemBaseViewModel
 
 #Region " ExamRecord_ "
 

@@ -9,7 +9,6 @@ Imports Tortenix.Xperios.Models
 Imports SkiaSharp
 
 Partial Public Class ExamRecordViewModel
-    Inherits ListModifyItemBaseViewModel
 
 
 #Region "Child Lookup: GroupMemberID_InviteAuditionSent"

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Core
 
 
 Partial Public Class ExamSessionApplicantViewModel
-    Inherits PupilActivityViewModel
     
     #Region "Code Generated Fields - Do NOT Modify"
     #End Region

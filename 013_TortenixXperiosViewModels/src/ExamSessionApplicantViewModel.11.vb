@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.DataProxy
 
 
 Partial Public Class ExamSessionApplicantViewModel
-    Inherits PupilActivityViewModel
 
 #Region " VISIBLE"
 

@@ -3,7 +3,6 @@ Imports Tortenix.Core.ViewModels
 Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class ExamSessionApplicantViewModel
-  Inherits PupilActivityViewModel
 
 
 #Region "Debtor Info"
@@ -614,143 +613,15 @@ Partial Public Class ExamSessionApplicantViewModel
     End Get
   End Property
 
-  Public ReadOnly Property [Debtor_DDSubmittedAmount_Visible] As Boolean
-    Get
-      Select Case UserCodeCheckVisibility(NameOf(Debtor_DDSubmittedAmount))
-        Case TortenixCoreEnums.CheckVisibilityEnum.No
-          Return False
-        Case TortenixCoreEnums.CheckVisibilityEnum.Yes
-          Return True
-        Case TortenixCoreEnums.CheckVisibilityEnum.Other
-          If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
-            ' A zero submitted amount hides the field in View mode, even when a submitted date
-            ' is present.
-            If Debtor_DDSubmittedAmount = 0 Then Return False
-            Return True
-          Else
-            Return True
-          End If
-        Case Else
-          Return False
-      End Select
-    End Get
-  End Property
 
-  <VSEditor("tblDebtor", "DDSubmittedDate")>
-  Public ReadOnly Property [Debtor_DDSubmittedDate] As [Date]?
-    Get
-      If Bootstrapper.IsDesignMode Then Return "01-Jan-2000"
-      Return Debtor_DebtorLK?.DDSubmittedDate
-    End Get
-  End Property
 
-  Public ReadOnly Property [Debtor_DDSubmittedDate_Formatted] As String
-    Get
-      Dim result As String = ""
-      If Not UserGetFormattedValue(NameOf(Debtor_DDSubmittedDate), result) Then
-        If Debtor_DDSubmittedDate.HasValue Then result = String.Format(Threading.Thread.CurrentThread.CurrentUICulture, "{0:dd-MMM-yy}", Debtor_DDSubmittedDate)
-      End If
 
-      Return result
-    End Get
-  End Property
 
-  'Wanted to put the label in code for Xperios Specific fields.
-  Public ReadOnly Property [Debtor_DDSubmittedDate_Label] As String
-    Get
-      Dim result As String = ""
-      If Not UserGetLabelDsc(NameOf(Debtor_DDSubmittedDate), result) Then
-        result = XperiosLanguage.GetLanguageString("DDSubmittedDate", "DDSubmitted Date")
-      End If
-      Return result
-    End Get
-  End Property
 
-  Public ReadOnly Property [Debtor_DDSubmittedDate_Visible] As Boolean
-    Get
-      Select Case UserCodeCheckVisibility(NameOf(Debtor_DDSubmittedDate))
-        Case TortenixCoreEnums.CheckVisibilityEnum.No
-          Return False
-        Case TortenixCoreEnums.CheckVisibilityEnum.Yes
-          Return True
-        Case TortenixCoreEnums.CheckVisibilityEnum.Other
-          If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
-            ' The submitted date is checked separately from the submitted amount, so either one
-            ' can show without the other.
-            If Not Debtor_DDSubmittedDate.HasValue Then Return False
-            Return True
-          Else
-            Return True
-          End If
-        Case Else
-          Return False
-      End Select
-    End Get
-  End Property
 
-  <VSEditor("tblDebtor", "GiftAidAgreementDate")>
-  Public ReadOnly Property [Debtor_GiftAidAgreementDate] As [Date]?
-    Get
-      If Bootstrapper.IsDesignMode Then Return "01-Jan-2000"
-      Return Debtor_DebtorLK?.GiftAidAgreementDate
-    End Get
-  End Property
 
-  Public ReadOnly Property [Debtor_GiftAidAgreementDate_Formatted] As String
-    Get
-      Dim result As String = ""
-      If Not UserGetFormattedValue(NameOf(Debtor_GiftAidAgreementDate), result) Then
-        If Debtor_GiftAidAgreementDate.HasValue Then result = String.Format(Threading.Thread.CurrentThread.CurrentUICulture, "{0:dd-MMM-yy}", Debtor_GiftAidAgreementDate)
-      End If
 
-      Return result
-    End Get
-  End Property
 
-  'Wanted to put the label in code for Xperios Specific fields.
-  Public ReadOnly Property [Debtor_GiftAidAgreementDate_Label] As String
-    Get
-      Dim result As String = ""
-      If Not UserGetLabelDsc(NameOf(Debtor_GiftAidAgreementDate), result) Then
-        result = XperiosLanguage.GetLanguageString("GiftAidAgreementDate", "Gift Aid Agreement Date")
-      End If
-      Return result
-    End Get
-  End Property
-
-  Public ReadOnly Property [Debtor_GiftAidAgreementDate_Visible] As Boolean
-    Get
-      Select Case UserCodeCheckVisibility(NameOf(Debtor_GiftAidAgreementDate))
-        Case TortenixCoreEnums.CheckVisibilityEnum.No
-          Return False
-        Case TortenixCoreEnums.CheckVisibilityEnum.Yes
-          Return True
-        Case TortenixCoreEnums.CheckVisibilityEnum.Other
-          If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
-            ' The gift aid date is hidden in View mode only when no date is stored or no debtor
-            ' is linked.
-            If Not Debtor_GiftAidAgreementDate.HasValue Then Return False
-            Return True
-          Else
-            Return True
-          End If
-        Case Else
-          Return False
-      End Select
-    End Get
-  End Property
-
-  'Last Payment Reminder.
-  <VSEditor("tblDebtor", "LastPaymentReminder")>
-  Public ReadOnly Property [Debtor_LastPaymentReminder] As [Date]?
-    Get
-      ' The design-time sample is converted to a Date through the culture-dependent string
-      ' conversion, as for the other dates.
-      If Bootstrapper.IsDesignMode Then Return "01-Jan-2000"
-      ' The result is Nothing when no debtor is linked or no reminder date is stored.
-      Return Debtor_DebtorLK?.LastPaymentReminder
-    End Get
-  End Property
 
 
 #End Region

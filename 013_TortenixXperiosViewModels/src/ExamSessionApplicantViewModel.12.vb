@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Models.TortenixCoreEnums
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ExamSessionApplicantViewModel
-    Inherits PupilActivityViewModel
 
 #Region "LookupCodes LKExamSession"
 

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class ExamSessionApplicantViewModel
-    Inherits PupilActivityViewModel
 
     'Model: tblLeaveReason
     <VSEditor("tblLeaveReason", "ApplyToGroupMemberships")>

@@ -5,8 +5,7 @@ Imports Tortenix.Xperios.Core
 ''' passed to user code is the property name without that suffix, so keep the key and the name
 ''' in step when renaming.
 ''' </summary>
-Public Class ExamSessionApplicantViewModel
-    Inherits PupilActivityViewModel
+Public Partial Class ExamSessionApplicantViewModel
 #Region "Propery Properties for DevExpress Designer"
     Public ReadOnly Property PupilID_LookedAfterChild_Label As String
         Get

@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Shared.ViewModels
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class ExamSessionApplicantViewModel
-    Inherits PupilActivityViewModel
 
 #Region "DiscountCodeID:LKDiscountCode"
     '-----------------------------------------------------------------------------
@@ -16,225 +15,37 @@ Partial Public Class ExamSessionApplicantViewModel
 
 #Region "DiscountCodeID_NoOfUses Properties"
 
-    ''' <summary>
-    ''' Visibility rule shared by the fields below: a user override of Hidden or Visible wins. On
-    ''' Auto, the Detailed view hides a field holding its empty value, and every other view mode
-    ''' shows it. Any other setting hides the field.
-    ''' </summary>
-    Public ReadOnly Property DiscountCodeID_NoOfUses_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("DiscountCodeID_NoOfUses")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Auto
-                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Detailed Then
-                        If DiscountCodeID_NoOfUses = 0 Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-            End Select
-            Return False
-        End Get
-    End Property
 
 
 #End Region
 
 #Region "DiscountCodeID_NoUsed Properties"
 
-    <VSEditor("tblDiscountCode", "NoUsed")>
-    Public ReadOnly Property DiscountCodeID_NoUsed As Integer
-        Get
-            ' Design-mode placeholder, so the designer has a value without loading data.
-            If TortenixCoreViewModels.Bootstrapper.IsDesignMode Then
-                Return 1
-            End If
-            Dim lItem = DiscountCodeID_DiscountCodeLK
-            If lItem Is Nothing Then
-                ' Returning Nothing from an Integer property yields 0, so a missing discount code
-                ' reads the same as a real count of zero.
-                Return Nothing
-            End If
-            Return lItem.NoUsed
-        End Get
-    End Property
 
-    Public ReadOnly Property DiscountCodeID_NoUsed_Label As String
-        Get
-            Dim Result As String = ""
-            ' A user-supplied label takes precedence; otherwise the language string for the key is
-            ' used, with the English text as fallback.
-            If Not UserGetLabelDsc("DiscountCodeID_NoUsed", Result) Then
-                Result = XperiosLanguage.GetLanguageString("NoUsed", "No Used")
-            End If
-            Return Result
-        End Get
-    End Property
 
-    Public ReadOnly Property DiscountCodeID_NoUsed_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("DiscountCodeID_NoUsed")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Auto
-                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Detailed Then
-                        ' Zero is also what a missing discount code gives, so both cases hide the
-                        ' field.
-                        If DiscountCodeID_NoUsed = 0 Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-            End Select
-            Return False
-        End Get
-    End Property
 
 
 #End Region
 
 #Region "DiscountCodeID_Email Properties"
 
-    <VSEditor("tblDiscountCode", "Email", MaxLength:=100)>
-    Public ReadOnly Property DiscountCodeID_Email As String
-        Get
-            If TortenixCoreViewModels.Bootstrapper.IsDesignMode Then
-                Return "(Email Value)"
-            End If
-            Dim lItem = DiscountCodeID_DiscountCodeLK
-            If lItem Is Nothing Then
-                Return Nothing
-            End If
-            Return lItem.Email
-        End Get
-    End Property
 
-    Public ReadOnly Property DiscountCodeID_Email_Label As String
-        Get
-            Dim Result As String = ""
-            If Not UserGetLabelDsc("DiscountCodeID_Email", Result) Then
-                Result = XperiosLanguage.GetLanguageString("Email", "Email")
-            End If
-            Return Result
-        End Get
-    End Property
 
-    Public ReadOnly Property DiscountCodeID_Email_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("DiscountCodeID_Email")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Auto
-                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Detailed Then
-                        ' In Visual Basic a Nothing string equals "", so the field is hidden both
-                        ' when there is no discount code and when the address is blank.
-                        If DiscountCodeID_Email = "" Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-            End Select
-            Return False
-        End Get
-    End Property
 
 
 #End Region
 
 #Region "DiscountCodeID_ServiceType Properties"
 
-    <VSEditor("tblDiscountCode", "ServiceType")>
-    Public ReadOnly Property DiscountCodeID_ServiceType As Guid?
-        Get
-            If TortenixCoreViewModels.Bootstrapper.IsDesignMode Then
-                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            End If
-            Dim lItem = DiscountCodeID_DiscountCodeLK
-            If lItem Is Nothing Then
-                Return Nothing
-            End If
-            Return lItem.ServiceType
-        End Get
-    End Property
 
-    Public ReadOnly Property DiscountCodeID_ServiceType_Label As String
-        Get
-            Dim Result As String = ""
-            If Not UserGetLabelDsc("DiscountCodeID_ServiceType", Result) Then
-                Result = XperiosLanguage.GetLanguageString("ServiceType", "Service Type")
-            End If
-            Return Result
-        End Get
-    End Property
 
-    Public ReadOnly Property DiscountCodeID_ServiceType_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("DiscountCodeID_ServiceType")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Auto
-                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Detailed Then
-                        ' Only a null Guid hides the field; a Guid.Empty value, as returned in
-                        ' design mode, is shown.
-                        If DiscountCodeID_ServiceType Is Nothing Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-            End Select
-            Return False
-        End Get
-    End Property
 
 
 #End Region
 
 #Region "DiscountCodeID_ActivitySection Properties"
 
-    <VSEditor("tblDiscountCode", "ActivitySection")>
-    Public ReadOnly Property DiscountCodeID_ActivitySection As Guid?
-        Get
-            If TortenixCoreViewModels.Bootstrapper.IsDesignMode Then
-                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            End If
-            Dim lItem = DiscountCodeID_DiscountCodeLK
-            If lItem Is Nothing Then
-                Return Nothing
-            End If
-            Return lItem.ActivitySection
-        End Get
-    End Property
 
-    Public ReadOnly Property DiscountCodeID_ActivitySection_Label As String
-        Get
-            Dim Result As String = ""
-            If Not UserGetLabelDsc("DiscountCodeID_ActivitySection", Result) Then
-                Result = XperiosLanguage.GetLanguageString("ActivitySection", "Activity Section")
-            End If
-            Return Result
-        End Get
-    End Property
 
     Public ReadOnly Property DiscountCodeID_ActivitySection_Visible As Boolean
         Get
@@ -520,21 +331,6 @@ Partial Public Class ExamSessionApplicantViewModel
 #End Region
 
 
-    ''' <summary>
-    ''' Awaitable form of the getter's background reload, for callers that must read the invoice
-    ''' fields only after loading. It does nothing when the cached item already matches
-    ''' InvoiceTransID.
-    ''' </summary>
-    Public Async Function EnsureInvoiceTransID_DLInvoiceLKLoadedAsync() As Task
-        If m_InvoiceTransID_DLInvoiceLK Is Nothing OrElse m_InvoiceTransID_DLInvoiceLK.ID <> InvoiceTransID Then
-            ' The refresh runs on a thread-pool thread; awaiting it here lets the caller resume
-            ' only after it completes.
-            Await Task.Run(
-            Async Function() As Task
-                Await m_InvoiceTransID_DLInvoiceLK.RefreshAsync()
-            End Function)
-        End If
-    End Function
 
     ''' <summary>
     ''' Invoice item behind InvoiceTransID. Setting it keeps InvoiceTransID in step with the item's

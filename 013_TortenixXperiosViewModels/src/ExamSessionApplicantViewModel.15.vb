@@ -5,8 +5,7 @@ Imports Tortenix.Xperios.Core
 ''' group: the value read through PupilID_PupilLK, a _Label caption, a _Visible flag and, for dates,
 ''' a _Formatted string. Nothing here writes back to the pupil.
 ''' </summary>
-Public Class ExamSessionApplicantViewModel
-    Inherits PupilActivityViewModel
+Public Partial Class ExamSessionApplicantViewModel
 
 
 #Region "PupilID_EducationEstablishment Properties"

@@ -2,7 +2,6 @@ Imports Tortenix.Core
 Imports Tortenix.Core.ViewModels
 Imports Tortenix.Xperios.Shared.ViewModels
 Partial Public Class ExamSessionApplicantViewModel
-    Inherits PupilActivityViewModel
 
 
 #Region "Investigation Fields"
@@ -440,223 +439,25 @@ Partial Public Class ExamSessionApplicantViewModel
         End Get
     End Property
 
-    Public ReadOnly Property InvoiceTransID_InvoiceType_AuditionInvoice_Visible As Boolean
-        Get
-            'The property will return the system default value if no value was found
-            Select Case UserCodeCheckVisibility("InvoiceTransID_InvoiceType_AuditionInvoice")
-                Case TortenixCoreEnums.CheckVisibilityEnum.AlwaysHidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.AlwaysVisible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Indeterminate
-                    'Indeterminate value
-                    Return True
-            End Select
-        End Get
-    End Property
-
-    Public ReadOnly Property InvoiceTransID_InvoiceType_EventInvoice_Visible As Boolean
-        Get
-            'The property will return the system default value if no value was found
-            Select Case UserCodeCheckVisibility("InvoiceTransID_InvoiceType_EventInvoice")
-                Case TortenixCoreEnums.CheckVisibilityEnum.AlwaysHidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.AlwaysVisible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Indeterminate
-                    'Indeterminate value
-                    Return True
-            End Select
-        End Get
-    End Property
-
-    Public ReadOnly Property InvoiceTransID_InvoiceType_StudyInvoice_Visible As Boolean
-        Get
-            'The property will return the system default value if no value was found
-            Select Case UserCodeCheckVisibility("InvoiceTransID_InvoiceType_StudyInvoice")
-                Case TortenixCoreEnums.CheckVisibilityEnum.AlwaysHidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.AlwaysVisible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Indeterminate
-                    'Indeterminate value
-                    Return True
-            End Select
-        End Get
-    End Property
-
-    Public ReadOnly Property InvoiceTransID_InvoiceType_ExamSessionInvoice_Visible As Boolean
-        Get
-            'The property will return the system default value if no value was found
-            Select Case UserCodeCheckVisibility("InvoiceTransID_InvoiceType_ExamSessionInvoice")
-                Case TortenixCoreEnums.CheckVisibilityEnum.AlwaysHidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.AlwaysVisible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Indeterminate
-                    'Indeterminate value
-                    Return True
-            End Select
-        End Get
-    End Property
-
-    Public ReadOnly Property InvoiceTransID_InvoiceType_TermlyInvoice_Visible As Boolean
-        Get
-            'The property will return the system default value if no value was found
-            Select Case UserCodeCheckVisibility("InvoiceTransID_InvoiceType_TermlyInvoice")
-                Case TortenixCoreEnums.CheckVisibilityEnum.AlwaysHidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.AlwaysVisible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Indeterminate
-                    'Indeterminate value
-                    Return True
-            End Select
-        End Get
-    End Property
-
-    <VSEditor("tblDLInvoice", "PaymentSchedule")>
-    Public ReadOnly Property InvoiceTransID_PaymentSchedule As Guid?
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Else
-                Return Me.InvoiceTransID_DLInvoiceLK?.PaymentSchedule
-            End If
-        End Get
-
-    End Property
 
 
-    Public ReadOnly Property InvoiceTransID_PaymentSchedule_Label As String
-        Get
-            Dim labelDsc As String = ""
-            If Not UserGetLabelDsc("InvoiceTransID_PaymentSchedule", labelDsc) Then
-                labelDsc = XperiosLanguage.GetLanguageString("PaymentSchedule", "Payment Schedule")
-            End If
-            Return labelDsc
-        End Get
-    End Property
 
 
-    Public ReadOnly Property InvoiceTransID_PaymentSchedule_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("InvoiceTransID_PaymentSchedule")
-                Case TortenixCoreEnums.CheckVisibilityEnum.AlwaysHidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.AlwaysVisible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Indeterminate
-                    Select Case Me.ViewMode
-                        Case TortenixCoreEnums.ViewModeEnum.Display
-                            ' The same nullable rule applies: in Display mode the field is
-                            ' hidden when there is no payment schedule or no linked invoice.
-                            If (InvoiceTransID_PaymentSchedule Is Nothing) Then
-                                Return False
-                            Else
-                                Return True
-                            End If
-                        Case Else
-                            Return True
-                    End Select
-            End Select
-        End Get
-    End Property
-
-    <VSEditor("tblDLInvoice", "CreatedBy")>
-    Public ReadOnly Property InvoiceTransID_CreatedBy As Guid
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Else
-                Return (Me.InvoiceTransID_DLInvoiceLK?.CreatedBy).GetValueOrDefault()
-            End If
-        End Get
-
-    End Property
 
 
-    Public ReadOnly Property InvoiceTransID_CreatedBy_Label As String
-        Get
-            Dim labelDsc As String = ""
-            If Not UserGetLabelDsc("InvoiceTransID_CreatedBy", labelDsc) Then
-                labelDsc = XperiosLanguage.GetLanguageString("CreatedBy", "Created By")
-            End If
-            Return labelDsc
-        End Get
-    End Property
 
 
-    ''' <summary>
-    ''' CreatedBy is a non-nullable Guid, so like AcademicYear it is never hidden by the
-    ''' view-mode rule.
-    ''' </summary>
-    Public ReadOnly Property InvoiceTransID_CreatedBy_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("InvoiceTransID_CreatedBy")
-                Case TortenixCoreEnums.CheckVisibilityEnum.AlwaysHidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.AlwaysVisible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Indeterminate
-                    Select Case Me.ViewMode
-                        Case TortenixCoreEnums.ViewModeEnum.Display
-                            Return True
-                        Case Else
-                            Return True
-                    End Select
-            End Select
-        End Get
-    End Property
-
-    <VSEditor("tblDLInvoice", "Tags", MaxLength:=4000)>
-    Public ReadOnly Property InvoiceTransID_Tags As String
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return "(Tags Value)"
-            Else
-                Return Me.InvoiceTransID_DLInvoiceLK?.Tags
-            End If
-        End Get
-
-    End Property
 
 
-    Public ReadOnly Property InvoiceTransID_Tags_Label As String
-        Get
-            Dim labelDsc As String = ""
-            If Not UserGetLabelDsc("InvoiceTransID_Tags", labelDsc) Then
-                labelDsc = XperiosLanguage.GetLanguageString("Tags", "Tags")
-            End If
-            Return labelDsc
-        End Get
-    End Property
 
 
-    Public ReadOnly Property InvoiceTransID_Tags_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("InvoiceTransID_Tags")
-                Case TortenixCoreEnums.CheckVisibilityEnum.AlwaysHidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.AlwaysVisible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Indeterminate
-                    Select Case Me.ViewMode
-                        Case TortenixCoreEnums.ViewModeEnum.Display
-                            ' Tags can hold up to 4000 characters. In Display mode they are
-                            ' hidden when Nothing or empty, by the same VB string comparison
-                            ' rule as Status.
-                            If (InvoiceTransID_Tags = "") Then
-                                Return False
-                            Else
-                                Return True
-                            End If
-                        Case Else
-                            Return True
-                    End Select
-            End Select
-        End Get
-    End Property
+
+
+
+
+
+
+
 
 #End Region
 
@@ -754,80 +555,13 @@ Partial Public Class ExamSessionApplicantViewModel
     End Property
 
 
-    <VSEditor("tblExamBoardCentre", "ExamBoardCentreDsc", MaxLength:=100)>
-    Public ReadOnly Property ExamCentre_ExamBoardCentreDsc As String
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return "(ExamBoardCentreDsc Value)"
-            Else
-                Return Me.ExamCentre_ExamBoardCentreLK?.ExamBoardCentreDsc
-            End If
-        End Get
-
-    End Property
 
 
-    Public ReadOnly Property ExamCentre_ExamBoardCentreDsc_Label As String
-        Get
-            Dim labelDsc As String = ""
-            If Not UserGetLabelDsc("ExamCentre_ExamBoardCentreDsc", labelDsc) Then
-                labelDsc = XperiosLanguage.GetLanguageString("ExamBoardCentreDsc", "Exam Board Centre")
-            End If
-            Return labelDsc
-        End Get
-    End Property
 
 
-    Public ReadOnly Property ExamCentre_ExamBoardCentreDsc_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("ExamCentre_ExamBoardCentreDsc")
-                Case TortenixCoreEnums.CheckVisibilityEnum.AlwaysHidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.AlwaysVisible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Indeterminate
-                    Select Case Me.ViewMode
-                        Case TortenixCoreEnums.ViewModeEnum.Display
-                            ' ExamCentre_ExamBoardCentreDsc is Nothing when no centre
-                            ' resolves. The = "" test treats that as empty, so in Display mode
-                            ' the field is hidden both for no centre and for a blank
-                            ' description.
-                            If (Me.ExamCentre_ExamBoardCentreDsc = "") Then
-                                Return False
-                            Else
-                                Return True
-                            End If
-                        Case Else
-                            Return True
-                    End Select
-            End Select
-        End Get
-    End Property
-
-    <VSEditor("tblExamBoardCentre", "ExamBoard")>
-    Public ReadOnly Property ExamCentre_ExamBoard As Guid
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Else
-                ' With no resolved centre, GetValueOrDefault gives the default Guid rather
-                ' than Nothing, because the property is non-nullable.
-                Return (Me.ExamCentre_ExamBoardCentreLK?.ExamBoard).GetValueOrDefault()
-            End If
-        End Get
-
-    End Property
 
 
-    Public ReadOnly Property ExamCentre_ExamBoard_Label As String
-        Get
-            Dim labelDsc As String = ""
-            If Not UserGetLabelDsc("ExamCentre_ExamBoard", labelDsc) Then
-                labelDsc = XperiosLanguage.GetLanguageString("ExamBoard", "Exam Board")
-            End If
-            Return labelDsc
-        End Get
-    End Property
+
 
 #End Region
 

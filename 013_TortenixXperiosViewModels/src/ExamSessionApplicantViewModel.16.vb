@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public Class ExamSessionApplicantViewModel
-	Inherits PupilActivityViewModel
 
 #Region "PupilID - Contact2IncludeInCorrespondence"
 

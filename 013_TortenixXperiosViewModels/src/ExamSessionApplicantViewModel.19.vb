@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ExamSessionApplicantViewModel
-    Inherits Tortenix.Xperios.ViewModels.PupilActivityViewModel
 
     <VSEditor("tblVATCode", "VATCodeRef", MaxLength:=30)>
     Public ReadOnly Property VATCode_VATCodeRef As String

@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Shared.ViewModels
 Imports Zendevio.Models
 
 Partial Public Class ExamSessionApplicantViewModel
-    Inherits PupilActivityViewModel
 
     '[Booker]
     Public Overrides Property Booker As System.Nullable(Of System.Guid)
@@ -278,47 +277,7 @@ Partial Public Class ExamSessionApplicantViewModel
     '[/Bursary1Amt]
 
 
-    '[Bursary2]
-    Public Overrides Property Bursary2 As System.Nullable(Of System.Guid)
-        Get
-            If IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            If ItemModel IsNot Nothing Then
-                If ItemModel.Bursary2 IsNot Nothing Then
-                    Return ItemModel.Bursary2
-                Else
-                    Return Nothing
-                End If
-            ElseIf LKExamSessionApplicantViewModel IsNot Nothing Then
-                Return LKExamSessionApplicantViewModel.GetValue(Of System.Nullable(Of System.Guid))("Bursary2")
-            Else
-                Return Nothing
-            End If
-        End Get
-        Set(ByVal value As System.Nullable(Of System.Guid))
-            If ItemModel IsNot Nothing Then
-                Dim prevValue As Nullable(Of Guid) = ItemModel.Bursary2
-                If ChangePropertyValue(Of System.Nullable(Of System.Guid))(ItemModel.Bursary2, value, "Bursary2") Then
-                    RaisePropertyChanged("Bursary2")
-                    ' When browsing, visibility depends on Bursary2.HasValue, so it is re-raised
-                    ' along with the value.
-                    RaisePropertyChanged("Bursary2_Visible")
-                    RaisePropertyChanged("Bursary2_Bursary2LK")
-                End If
-                ItemModel.MarkAsModified()
-                If Attached Then ParentCollection.Modified = True
-                Modified = True
-                PropertyModified(Of Nullable(Of Guid))("Bursary2", prevValue, True)
-            End If
-        End Set
-    End Property
 
-    Public Overrides ReadOnly Property Bursary2_Label As String
-        Get
-            Dim retVal As String = ""
-            If Not UserGetLabelDsc("Bursary2", retVal) Then retVal = XperiosLanguage.GetLanguageString("Bursary2", "Bursary 2")
-            Return retVal
-        End Get
-    End Property
 
     Public Overrides Property Bursary2_IsChecked As Boolean
         Get
@@ -364,13 +323,6 @@ Partial Public Class ExamSessionApplicantViewModel
         End Get
     End Property
 
-    Public Overrides ReadOnly Property Bursary2_ToolTip As String
-        Get
-            Dim t As String = UserDefinedToolTip("Bursary2")
-            If t = "" Then t = ""
-            Return t
-        End Get
-    End Property
     '[/Bursary2]
 
     '[Bursary2Amt]
@@ -384,42 +336,7 @@ Partial Public Class ExamSessionApplicantViewModel
         End Get
     End Property
 
-    Public Overrides Property Bursary2Amt As Decimal
-        Get
-            If IsDesignMode Then Return 1
-            If ItemModel IsNot Nothing Then
-                Return ItemModel.Bursary2Amt
-            ElseIf LKExamSessionApplicantViewModel IsNot Nothing Then
-                Return LKExamSessionApplicantViewModel.GetValue(Of Decimal)("Bursary2Amt")
-            Else
-                ' Nothing converts to 0 for a Decimal. With neither an ItemModel nor a lookup the
-                ' amount reads as 0, and the field is hidden when browsing.
-                Return Nothing
-            End If
-        End Get
-        Set(ByVal value As Decimal)
-            If ItemModel IsNot Nothing Then
-                Dim prevValue As Decimal = ItemModel.Bursary2Amt
-                If ChangePropertyValue(Of Decimal)(ItemModel.Bursary2Amt, value, "Bursary2Amt") Then
-                    RaisePropertyChanged("Bursary2Amt")
-                    ' The formatted text derives from the amount and is re-raised with it.
-                    RaisePropertyChanged("Bursary2Amt_Formatted")
-                End If
-                ItemModel.MarkAsModified()
-                If Attached Then ParentCollection.Modified = True
-                Modified = True
-                PropertyModified(Of Decimal)("Bursary2Amt", prevValue, True)
-            End If
-        End Set
-    End Property
 
-    Public Overrides ReadOnly Property Bursary2Amt_Label As String
-        Get
-            Dim retVal As String = ""
-            If Not UserGetLabelDsc("Bursary2Amt", retVal) Then retVal = XperiosLanguage.GetLanguageString("Bursary2Amt", "Bursary 2Amt")
-            Return retVal
-        End Get
-    End Property
 
     Public Overrides ReadOnly Property Bursary2Amt_Visible As Boolean
         Get
@@ -440,13 +357,6 @@ Partial Public Class ExamSessionApplicantViewModel
         End Get
     End Property
 
-    Public Overrides ReadOnly Property Bursary2Amt_ToolTip As String
-        Get
-            Dim t As String = UserDefinedToolTip("Bursary2Amt")
-            If t = "" Then t = ""
-            Return t
-        End Get
-    End Property
     '[/Bursary2Amt]
 
     Public ReadOnly Property ChangeRequestDate_Formatted As String
@@ -465,47 +375,7 @@ Partial Public Class ExamSessionApplicantViewModel
         End Get
     End Property
 
-    Public Overrides Property ChangeRequestDate As System.Nullable(Of Date)
-        Get
-            ' Design mode returns here before either ItemModel or the lookup is touched.
-            If IsDesignMode Then Return CDate("01-Jan-2000")
-            If ItemModel IsNot Nothing Then
-                If ItemModel.ChangeRequestDate IsNot Nothing Then
-                    Return ItemModel.ChangeRequestDate
-                Else
-                    Return Nothing
-                End If
-            ElseIf LKExamSessionApplicantViewModel IsNot Nothing Then
-                Return LKExamSessionApplicantViewModel.GetValue(Of System.Nullable(Of Date))("ChangeRequestDate")
-            Else
-                Return Nothing
-            End If
-        End Get
-        Set(ByVal value As System.Nullable(Of Date))
-            If ItemModel IsNot Nothing Then
-                Dim prevValue As Nullable(Of Date) = ItemModel.ChangeRequestDate
-                If ChangePropertyValue(Of System.Nullable(Of Date))(ItemModel.ChangeRequestDate, value, "ChangeRequestDate") Then
-                    RaisePropertyChanged("ChangeRequestDate")
-                    ' The formatted text and the Browse-mode visibility both derive from the date,
-                    ' so both are re-raised with it.
-                    RaisePropertyChanged("ChangeRequestDate_Formatted")
-                    RaisePropertyChanged("ChangeRequestDate_Visible")
-                End If
-                ItemModel.MarkAsModified()
-                If Attached Then ParentCollection.Modified = True
-                Modified = True
-                PropertyModified(Of Nullable(Of Date))("ChangeRequestDate", prevValue, True)
-            End If
-        End Set
-    End Property
 
-    Public Overrides ReadOnly Property ChangeRequestDate_Label As String
-        Get
-            Dim retVal As String = ""
-            If Not UserGetLabelDsc("ChangeRequestDate", retVal) Then retVal = XperiosLanguage.GetLanguageString("ChangeRequestDate", "Change Request Date")
-            Return retVal
-        End Get
-    End Property
 
     Public Overrides Property ChangeRequestDate_IsChecked As Boolean
         Get
@@ -540,51 +410,9 @@ Partial Public Class ExamSessionApplicantViewModel
         End Get
     End Property
 
-    Public Overrides ReadOnly Property ChangeRequestDate_ToolTip As String
-        Get
-            Dim t As String = UserDefinedToolTip("ChangeRequestDate")
-            If t = "" Then t = ""
-            Return t
-        End Get
-    End Property
 
 
-    '[ChangeRequestInfo]
-    Public Overrides Property ChangeRequestInfo As String
-        Get
-            If IsDesignMode Then Return "(ChangeRequestInfo Value)"
-            If ItemModel IsNot Nothing Then
-                ' The text is returned as stored, so it may be Nothing.
-                Return ItemModel.ChangeRequestInfo
-            ElseIf LKExamSessionApplicantViewModel IsNot Nothing Then
-                Return LKExamSessionApplicantViewModel.GetValue(Of String)("ChangeRequestInfo")
-            Else
-                Return Nothing
-            End If
-        End Get
-        Set(ByVal value As String)
-            ' A Nothing value is ignored, so the text cannot be set to Nothing here, and assigning
-            ' "" is how it is emptied. Without an ItemModel the assignment is dropped.
-            If value IsNot Nothing AndAlso ItemModel IsNot Nothing Then
-                Dim prevValue As String = ItemModel.ChangeRequestInfo
-                If ChangePropertyValue(Of String)(ItemModel.ChangeRequestInfo, value, "ChangeRequestInfo") Then
-                    RaisePropertyChanged("ChangeRequestInfo")
-                End If
-                ItemModel.MarkAsModified()
-                If Attached Then ParentCollection.Modified = True
-                Modified = True
-                PropertyModified(Of String)("ChangeRequestInfo", prevValue, True)
-            End If
-        End Set
-    End Property
 
-    Public Overrides ReadOnly Property ChangeRequestInfo_Label As String
-        Get
-            Dim retVal As String = ""
-            If Not UserGetLabelDsc("ChangeRequestInfo", retVal) Then retVal = XperiosLanguage.GetLanguageString("ChangeRequestInfo", "Change Request Info")
-            Return retVal
-        End Get
-    End Property
 
     Public Overrides ReadOnly Property ChangeRequestInfo_Visible As Boolean
         Get
@@ -605,55 +433,9 @@ Partial Public Class ExamSessionApplicantViewModel
         End Get
     End Property
 
-    Public Overrides ReadOnly Property ChangeRequestInfo_ToolTip As String
-        Get
-            Dim t As String = UserDefinedToolTip("ChangeRequestInfo")
-            If t = "" Then t = ""
-            Return t
-        End Get
-    End Property
     '[/ChangeRequestInfo]
 
 
-    '[Debtor]
-    Public Overrides Property Debtor As System.Nullable(Of System.Guid)
-        Get
-            If IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            If ItemModel IsNot Nothing Then
-                If ItemModel.Debtor IsNot Nothing Then
-                    Return ItemModel.Debtor
-                Else
-                    Return Nothing
-                End If
-            ElseIf LKExamSessionApplicantViewModel IsNot Nothing Then
-                ' Without an ItemModel the value is read from the lookup by a literal key. That
-                ' key does not follow a rename of the property.
-                Return LKExamSessionApplicantViewModel.GetValue(Of System.Nullable(Of System.Guid))("Debtor")
-            Else
-                Return Nothing
-            End If
-        End Get
-        Set(ByVal value As System.Nullable(Of System.Guid))
-            ' Without an ItemModel the assignment is dropped, even though the getter may still
-            ' show a value from the lookup.
-            If ItemModel IsNot Nothing Then
-                ' Captured before ChangePropertyValue so that PropertyModified receives the old
-                ' value.
-                Dim prevValue As Nullable(Of Guid) = ItemModel.Debtor
-                If ChangePropertyValue(Of System.Nullable(Of System.Guid))(ItemModel.Debtor, value, "Debtor") Then
-                    RaisePropertyChanged("Debtor")
-                    RaisePropertyChanged("Debtor_Visible")
-                    RaisePropertyChanged("Debtor_DebtorLK")
-                End If
-                ' These steps run whether or not a change was reported, so assigning the same
-                ' debtor still marks everything as modified.
-                ItemModel.MarkAsModified()
-                If Attached Then ParentCollection.Modified = True
-                Modified = True
-                PropertyModified(Of Nullable(Of Guid))("Debtor", prevValue, True)
-            End If
-        End Set
-    End Property
     '[/Debtor]
 
 End Class

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class ExamSessionApplicantViewModel
-    Inherits PupilActivityViewModel
 
     Public Overloads Async Function GetItemAsync() As Task(Of ServerReplyContext)
         Dim msrc = Await Me.ParentCollection.GetItemAsync(Me.ExamSessionApplicant)
@@ -91,29 +90,12 @@ Partial Public Class ExamSessionApplicantViewModel
 
     End Sub
 
-    ''' <summary>
-    ''' This always reports True once the base lookups have loaded without throwing.
-    ''' </summary>
-    Public Overloads Async Function LoadLookupsAsync() As Task(Of Boolean)
-        Await MyBase.LoadLookupsAsync()
-
-
-        Me.LookupsLoaded = True
-        Return True
-
-    End Function
 
     Protected Overloads Async Function EnsureInvoiceTransID_DLInvoiceLKLoadedAsync() As Task
 
     End Function
 
-    Protected Overloads Async Function EnsureExamSessionGrade_ExamSessionGradeLKLoadedAsync() As Task
 
-    End Function
-
-    Protected Overloads Async Function EnsureExamSessionTimeSlot_ExamSessionTimeSlotLKLoadedAsync() As Task
-
-    End Function
 
     Protected Overloads Async Function EnsurePupilID_PupilLKLoadedAsync() As Task
 

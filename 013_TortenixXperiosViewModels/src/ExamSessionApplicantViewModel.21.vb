@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ExamSessionApplicantViewModel
-	Inherits PupilActivityViewModel
 
 	''' <summary>
 	''' Every field property here reads from the same sources in a fixed order. In design mode

@@ -4,91 +4,14 @@ Imports Tortenix.Xperios.Shared.ViewModels
 Imports System.ComponentModel
 
 Partial Public Class ExamSessionApplicantViewModel
-    Inherits PupilActivityViewModel
 
 #Region "UI Model"
 
-    Public ReadOnly Property Remission_ServiceTypeCategoryGroup_HomeTuition_Visible As Boolean
-        Get
-            ' Category-group flags skip the view-mode and value checks, so UserVisible always
-            ' counts as shown.
-            Select Case UserCodeCheckVisibility("Remission_ServiceTypeCategoryGroup_HomeTuition")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-
-                Case TortenixCoreEnums.CheckVisibilityEnum.UserVisible
-                    Return True
-                Case Else
-                    Return False
-            End Select
-
-        End Get
-    End Property
-
-    Public ReadOnly Property Remission_ServiceTypeCategoryGroup_Events_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Remission_ServiceTypeCategoryGroup_Events")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-
-                Case TortenixCoreEnums.CheckVisibilityEnum.UserVisible
-                    Return True
-                Case Else
-                    Return False
-            End Select
-
-        End Get
-    End Property
-
-    Public ReadOnly Property Remission_ServiceTypeCategoryGroup_GroupMembership_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Remission_ServiceTypeCategoryGroup_GroupMembership")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-
-                Case TortenixCoreEnums.CheckVisibilityEnum.UserVisible
-                    Return True
-                Case Else
-                    Return False
-            End Select
-
-        End Get
-    End Property
-
-    <VSEditor("tblRemission", "ServiceType")>
-    Public ReadOnly Property Remission_ServiceType As Guid?
-        Get
-            ' When Bootstrapper.IsDesignMode is set, a fixed sample is returned and the lookup is
-            ' never read.
-            If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-
-            Return Remission_RemissionLK?.ServiceType
-        End Get
-    End Property
 
 
-    Public ReadOnly Property Remission_ServiceType_Label As String
-        Get
-            Dim label As String = ""
 
-            ' label is used only when the call returns True. Otherwise the localized string with
-            ' its English fallback applies.
-            If UserGetLabelDsc("Remission_ServiceType", label) Then
-                Return label
-            End If
 
-            Return XperiosLanguage.GetLanguageString("ServiceType", "Service Type")
-        End Get
-    End Property
+
 
     Public ReadOnly Property Remission_ServiceType_Visible As Boolean
         Get

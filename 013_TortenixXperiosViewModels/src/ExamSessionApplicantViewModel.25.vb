@@ -7,7 +7,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class ExamSessionApplicantViewModel
-Inherits PupilActivityViewModel
 
 
 #Region "Control Properties"
@@ -656,38 +655,7 @@ Inherits PupilActivityViewModel
 	End Get
 	End Property
 	
-	Public ReadOnly Property VATCode_Archive_Label As String
-	Get
-		
-		Dim sLabelDsc As String
-		sLabelDsc = ""
-        If Me.UserGetLabelDsc("VATCode_Archive", sLabelDsc) Then
-            Return sLabelDsc
-        End If
-		
-        VATCode_Archive_Label = XperiosLanguage.GetLanguageString("Archive", "Archive")
-		
-	End Get
-	End Property
 	
-	Public ReadOnly Property VATCode_Archive_Visible As Boolean
-	Get
-		
-        Dim eVisible As TortenixCoreEnums.CheckVisibilityEnum
-        eVisible = Me.UserCodeCheckVisibility("VATCode_Archive")
-        If eVisible = TortenixCoreEnums.CheckVisibilityEnum.AlwaysInvisible Then
-            Return False
-        ElseIf eVisible = TortenixCoreEnums.CheckVisibilityEnum.AlwaysVisible Then
-            Return True
-        End If
-        ' Archive is visible in every mode unless user code hides it.
-        If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.EditMode Then
-            Return True
-        End If
-        Return True
-        
-	End Get
-	End Property
 	
 	#End Region
 	
@@ -727,79 +695,10 @@ Inherits PupilActivityViewModel
 		
 	End Sub
 	
-	Public Property ExamDetails_IsExpanded As Boolean
-	Get
-		Return m_ExamDetails_IsExpanded
-	End Get
-	Set(value As Boolean)
-		' ChangePropertyValue returns True only when the value really changes, so setting the
-		' current value raises no notification and starts no background work.
-		If Me.ChangePropertyValue(m_ExamDetails_IsExpanded, value, String.Empty) Then
-			
-			Me.RaisePropertyChanged("ExamDetails_IsExpanded")
-			
-			Task.Run( _
-					Async Function() As Task
-						
-					End Function _
-					)
-			
-			
-		End If
-	End Set
-	End Property
 	
-	Public Property ExamSessionViewModel As ExamSessionViewModel
-	Get
-		Return Me.m_ExamSessionViewModel
-	End Get
-	Set(value As ExamSessionViewModel)
-		' The notification is raised only when ChangePropertyValue reports an actual change.
-		If Me.ChangePropertyValue(Me.m_ExamSessionViewModel, value, String.Empty) Then
-			Me.RaisePropertyChanged("ExamSessionViewModel")
-		End If
-	End Set
-	End Property
 	
-	Public Overrides Property ServiceType As Guid
-	Get
-		If Bootstrapper.IsDesignMode Then
-			Return Guid.Empty
-		End If
-        ' A pupil-activity lookup row takes precedence; the exam session's service type is the
-        ' fallback.
-        If Me.LKPupilActivityViewModel IsNot Nothing Then
-            Return Me.LKPupilActivityViewModel.GetValue(Of Guid)("ServiceType")
-        Else
-            Return Me.ExamSession_ServiceType
-        End If
-	End Get
-	Set(value As Guid)
-		' ServiceType is derived only, so any caller that assigns it gets an exception.
-		Throw New Exception("Setting ServiceType Not Implemented")
-	End Set
-	End Property
 	
-	Public Overrides Property StartDate As Date?
-	Get
-		' StartDate mirrors ApplicationDateTime, and assignments to it are discarded.
-		Return Me.ApplicationDateTime
-	End Get
-	Set(value As Date?)
-	End Set
-	End Property
 	
-	Public Overrides ReadOnly Property ActivityDsc As String
-	Get
-		' This requires a non-null ParentCollection. Under an exam-session parent the description
-		' is blank; otherwise it reads LKExamSessionApplicantViewModel, which must then be
-		' non-null.
-		If Me.ParentCollection.ParentViewModelIsExamSession Then
-            Return ""
-        End If
-        Return Me.LKExamSessionApplicantViewModel.ExamSessionDsc
-	End Get
-	End Property
 	
 	Public Overrides ReadOnly Property ActivityDate As Date
 	Get
@@ -828,21 +727,6 @@ Inherits PupilActivityViewModel
 	End Get
 	End Property
 	
-	Public Overrides Property AcademicYear As Guid?
-	Get
-		' Under an event parent, or when there is no lookup row, the year comes from
-		' ExamSession_AcademicYear rather than from the lookup row.
-		If Me.ParentCollection.ParentViewModelIsEvent Then
-            Return Me.ExamSession_AcademicYear
-        End If
-        If Me.LKExamSessionApplicantViewModel Is Nothing Then
-            Return Me.ExamSession_AcademicYear
-        End If
-        Return Me.LKExamSessionApplicantViewModel.AcademicYear
-	End Get
-	Set(value As Guid?)
-	End Set
-	End Property
 	
 	Public Overrides ReadOnly Property StatusIconColor As TortenixCoreEnums.StandardColoursEnum
 	Get
@@ -870,11 +754,6 @@ Inherits PupilActivityViewModel
 	End Get
 	End Property
 	
-	Public Overrides ReadOnly Property StatusIcon As String
-	Get
-		Return "TransferNone"
-	End Get
-	End Property
 	
 	Public Overrides ReadOnly Property StatusIconToolTip As String
 	Get
@@ -899,12 +778,5 @@ Inherits PupilActivityViewModel
 	End Get
 	End Property
 	
-	Public ReadOnly Property PupilDisplayName As String
-	Get
-		' A missing first or last name counts as empty under &, which leaves a leading or trailing
-		' space in the result.
-		Return Me.PupilID_FirstName & " " & Me.PupilID_LastName
-	End Get
-	End Property
 	
 End Class

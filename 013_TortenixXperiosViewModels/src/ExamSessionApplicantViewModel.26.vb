@@ -15,34 +15,13 @@ Imports Tortenix.Xperios.Shared.Models
 
 
 Partial Public Class ExamSessionApplicantViewModel
-    Inherits PupilActivityViewModel
 
 #Region " Display Language Properties "
 
-    Public ReadOnly Property ExamDetails_Header As String
-        Get
-            Return XperiosLanguage.GetLanguageString("ExamDetails_Header", "Exam Details")
-        End Get
-    End Property
-
-    Public ReadOnly Property Finish_Label As String
-        Get
-            Return XperiosLanguage.GetLanguageString("Finished_Label", "Finished")
-        End Get
-    End Property
-
-    Public ReadOnly Property Name_Label As String
-        Get
-            Return XperiosLanguage.GetLanguageString("Name_Label", "Name")
-        End Get
-    End Property
 
 
-    Public ReadOnly Property PupilDetailsHeader_Label As String
-        Get
-            Return XperiosLanguage.GetLanguageString("PupilDetails_Label", "Pupil Details")
-        End Get
-    End Property
+
+
 
 #End Region
 
@@ -54,19 +33,6 @@ Partial Public Class ExamSessionApplicantViewModel
         Return (Status = "A" OrElse Status = "M" OrElse Status = "R")
     End Function
 
-    ''' <summary>
-    ''' Returns True only when it has supplied FormattedValue. The discount amount is labelled
-    ''' with the discount code description.
-    ''' </summary>
-    Public Overrides Function UserGetLabelDsc(ByVal PropertyName As String, ByRef FormattedValue As String) As Boolean
-        Select Case PropertyName
-            Case "DiscountCodeAmt"
-                FormattedValue = DiscountCodeID_DiscountCodeDsc
-                Return True
-            Case Else
-        End Select
-        Return False
-    End Function
 
     Public Overrides Async Function GetPupilActivityAsync() As Task(Of ServerReplyContext)
         Dim LServerReplyContext As ServerReplyContext = Await MyBase.GetPupilActivityAsync()
@@ -74,37 +40,11 @@ Partial Public Class ExamSessionApplicantViewModel
         Return LServerReplyContext
     End Function
 
-    ''' <summary>
-    ''' Each field is mandatory when its session or grade flag is set. It is hidden when the
-    ''' flag is off or the session or grade is not loaded.
-    ''' </summary>
-    Public Overrides Function UserCodeCheckVisibility(ByVal PropertyName As String) As CheckVisibilityEnum
-        Select Case PropertyName
-            Case "TeacherGivenPermission"
-                Return If(ExamSessionViewModel IsNot Nothing AndAlso ExamSessionViewModel.RequestTeacherPermission, CheckVisibilityEnum.Mandatory, CheckVisibilityEnum.Hide)
-
-            Case "PrerequisiteResult"
-                Return If(ExamSessionViewModel IsNot Nothing AndAlso ExamSessionViewModel.RequestPrerequisite, CheckVisibilityEnum.Mandatory, CheckVisibilityEnum.Hide)
-
-            Case "AccompanistRequired"
-                Return If(ExamSessionGrade_ExamSessionGradeLK IsNot Nothing AndAlso ExamSessionGrade_ExamSessionGradeLK.OfferAccompanist, CheckVisibilityEnum.Mandatory, CheckVisibilityEnum.Hide)
-
-            Case Else
-        End Select
-        Return MyBase.UserCodeCheckVisibility(PropertyName)
-    End Function
 
     Public Overrides Function IncludeInFilteredList() As Boolean
         Return (Status = "A" OrElse Status = "R" OrElse Status = "M")
     End Function
 
-    ''' <summary>
-    ''' The base records the change first, then the property name is checked for recalculation.
-    ''' </summary>
-    Public Overrides Sub PropertyModified(Of P)(ByVal PropertyName As String, ByVal OldValue As P, Optional ByVal SetModified As Boolean = True)
-        MyBase.PropertyModified(PropertyName, OldValue, SetModified)
-        CheckCalculationRequired(PropertyName)
-    End Sub
 
     Protected Friend Overrides Async Function CalculateValuesAsync() As Task(Of ServerReplyContext)
         Dim LServerReplyContext As ServerReplyContext = Await MyBase.CalculateValuesAsync()
@@ -182,21 +122,8 @@ Partial Public Class ExamSessionApplicantViewModel
         End Set
     End Property
 
-    ''' <summary>
-    ''' Base code reads the service type through the resolution above.
-    ''' </summary>
-    Protected Friend Overrides ReadOnly Property LKServiceTypeViewModel As LKServiceTypeViewModel
-        Get
-            Return ServiceType_ServiceTypeLK
-        End Get
-    End Property
 
 
-    Protected Friend Overrides ReadOnly Property ServiceTypeCategory As ServiceTypeModel.ServiceTypeCategoryEnum
-        Get
-            Return ServiceTypeModel.ServiceTypeCategoryEnum.ExamSessionApplicant
-        End Get
-    End Property
 
 #End Region
 

@@ -7,7 +7,6 @@ Imports Microsoft.SqlServer.Management.SqlParser.Parser
 Imports Tortenix.Xperios.Shared.DataProxy
 
 Partial Public Class ExamSessionApplicantViewModel
-    Inherits PupilActivityViewModel
 
 #Region "Methods"
 
@@ -30,18 +29,7 @@ Partial Public Class ExamSessionApplicantViewModel
         Return Await Task.FromResult(New Core.ServerReplyContext)
     End Function
 
-    Public Overridable Async Function EnsureItemLoadedAsync() As Task(Of Core.ServerReplyContext)
-        If Me.ItemModel Is Nothing Then
-            ' Mask 0 fetches the record by its own id.
-            Return Await Me.GetItemAsync(0)
-        End If
 
-        Return New Core.ServerReplyContext
-    End Function
-
-    Public Overridable Async Function GetItemAsync(dependantsMask As Integer) As Task(Of Core.ServerReplyContext)
-        Return Await Me.GetItemAsync(Me.ExamSessionApplicant, dependantsMask)
-    End Function
 
     Public Overridable Async Function GetItemAsync(id As Integer, dependantsMask As Integer) As Task(Of Core.ServerReplyContext)
         Me.IncludeDependantsMask = dependantsMask

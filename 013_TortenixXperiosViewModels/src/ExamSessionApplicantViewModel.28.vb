@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Core.ViewModels
 
 Partial Public Class ExamSessionApplicantViewModel
-    Inherits PupilActivityViewModel
 
     ''' <summary>
     ''' Added or modified items are sent as a full model and deleted items as the key only. If
@@ -82,17 +81,6 @@ Partial Public Class ExamSessionApplicantViewModel
         End If
     End Function
 
-''' <summary>
-''' The base result is not inspected and this always returns True. LookupsLoaded is set only
-''' after the base load has finished, so anything reading the flag sees the base lookups already
-''' in place.
-''' </summary>
-Protected Overrides Async Function LoadLookupsAsync() As Threading.Tasks.Task(Of Boolean)
-  Await MyBase.LoadLookupsAsync()
-  Me.LookupsLoaded = True
-
-  Return True
-End Function
 
 ''' <summary>
 ''' Keys are compared exactly, character for character, so callers must pass the field address

@@ -7,64 +7,10 @@ Imports Tortenix.Xperios.Shared.DataProxy
 Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class ExamSessionApplicantViewModel
-    Inherits PupilActivityViewModel
 
 #Region "Debtor"
 
-    Public Overrides Property Debtor As Guid?
-        Get
-            ' Sources are checked in a fixed order: design mode first, then the bound
-            ' ItemModel, then the lookup view model. In design mode the getter never touches
-            ' ItemModel or the lookup. With none of these, Debtor is Nothing.
-            If Bootstrapper.IsDesignMode Then
-                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            ElseIf Me.ItemModel IsNot Nothing Then
-                Return Me.ItemModel.Debtor
-            ElseIf LKExamSessionApplicantViewModel IsNot Nothing Then
-                Return LKExamSessionApplicantViewModel.GetValue(Of Guid?)("Debtor")
-            Else
-                Return Nothing
-            End If
-        End Get
-        Set(value As Guid?)
-            ' With no ItemModel the setter does nothing. A view model backed only by
-            ' LKExamSessionApplicantViewModel cannot be edited through these setters.
-            If Me.ItemModel IsNot Nothing Then
-                ' Captured before ChangePropertyValue so that PropertyModified receives the
-                ' value as it was before this assignment.
-                Dim OldValue = Me.ItemModel.Debtor
-                Dim _propChanged = Me.ChangePropertyValue(Me.ItemModel.Debtor, value, "Debtor")
-                If _propChanged = True Then
-                    ' The visibility and lookup bindings depend on Debtor. They are refreshed
-                    ' only when the value actually changed.
-                    RaisePropertyChanged("Debtor")
-                    RaisePropertyChanged("Debtor_Visible")
-                    RaisePropertyChanged("Debtor_DebtorLK")
-                End If
-                ' Runs even when ChangePropertyValue reports no change. Assigning the current
-                ' value therefore still marks the item, the parent collection (when attached)
-                ' and this view model as modified. Every setter in this class follows this
-                ' rule.
-                Me.ItemModel.MarkAsModified()
-                If Attached Then ParentCollection.Modified = True
-                Modified = True
-                PropertyModified("Debtor", OldValue, True)
-            End If
 
-        End Set
-    End Property
-
-    Public Overrides ReadOnly Property Debtor_Label As String
-        Get
-            Dim LabelDsc As String = ""
-            ' A user-defined label takes precedence; otherwise the language string keyed
-            ' "Debtor" is used.
-            If UserGetLabelDsc("Debtor", LabelDsc) = False Then
-                LabelDsc = XperiosLanguage.GetLanguageString("Debtor", "Debtor")
-            End If
-            Return LabelDsc
-        End Get
-    End Property
 
     Public Overrides Property Debtor_IsChecked As Boolean
         Get
@@ -110,18 +56,6 @@ Partial Public Class ExamSessionApplicantViewModel
         End Get
     End Property
 
-    Public Overrides ReadOnly Property Debtor_ToolTip As String
-        Get
-            Dim ToolTipText As String = Me.UserDefinedToolTip("Debtor")
-            ' VB's = treats Nothing as equal to "", so this turns a Nothing from
-            ' UserDefinedToolTip into "". Because of that, the tooltip getters in this class
-            ' never return Nothing.
-            If ToolTipText = "" Then
-                ToolTipText = ""
-            End If
-            Return ToolTipText
-        End Get
-    End Property
 
 #End Region
 
@@ -140,50 +74,7 @@ Partial Public Class ExamSessionApplicantViewModel
         End Get
     End Property
 
-    Public Overrides Property Discount As Decimal
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return 1
-            ElseIf Me.ItemModel IsNot Nothing Then
-                Return Me.ItemModel.Discount
-            ElseIf LKExamSessionApplicantViewModel IsNot Nothing Then
-                Return LKExamSessionApplicantViewModel.GetValue(Of Decimal)("Discount")
-            Else
-                ' Nothing for a Decimal is 0. With no item and no lookup, Discount therefore
-                ' reads as 0, is hidden in list view and formats as a zero amount.
-                Return Nothing
-            End If
-        End Get
-        Set(value As Decimal)
-            If Me.ItemModel IsNot Nothing Then
-                Dim OldValue = Me.ItemModel.Discount
-                Dim _propChanged = Me.ChangePropertyValue(Me.ItemModel.Discount, value, "Discount")
-                If _propChanged = True Then
-                    RaisePropertyChanged("Discount")
-                    ' Discount_Formatted is derived from Discount, so it has to be refreshed
-                    ' together with it.
-                    RaisePropertyChanged("Discount_Formatted")
-                End If
-                Me.ItemModel.MarkAsModified()
-                ' Only an attached view model has a ParentCollection to flag; a detached one
-                ' only marks itself.
-                If Attached Then ParentCollection.Modified = True
-                Modified = True
-                PropertyModified("Discount", OldValue, True)
-            End If
 
-        End Set
-    End Property
-
-    Public Overrides ReadOnly Property Discount_Label As String
-        Get
-            Dim LabelDsc As String = ""
-            If UserGetLabelDsc("Discount", LabelDsc) = False Then
-                LabelDsc = XperiosLanguage.GetLanguageString("Discount", "Discount")
-            End If
-            Return LabelDsc
-        End Get
-    End Property
 
     Public Overrides ReadOnly Property Discount_Visible As Boolean
         Get
@@ -210,15 +101,6 @@ Partial Public Class ExamSessionApplicantViewModel
         End Get
     End Property
 
-    Public Overrides ReadOnly Property Discount_ToolTip As String
-        Get
-            Dim ToolTipText As String = Me.UserDefinedToolTip("Discount")
-            If ToolTipText = "" Then
-                ToolTipText = ""
-            End If
-            Return ToolTipText
-        End Get
-    End Property
 
 #End Region
 
@@ -312,52 +194,7 @@ Partial Public Class ExamSessionApplicantViewModel
 
 #Region "DiscountCodeID"
 
-    Public Overrides Property DiscountCodeID As Guid?
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            ElseIf Me.ItemModel IsNot Nothing Then
-                ' Returns Nothing both when the value is missing and when ItemModel holds
-                ' Nothing. The lookup is not consulted once an ItemModel is bound.
-                If Me.ItemModel.DiscountCodeID.HasValue Then
-                    Return Me.ItemModel.DiscountCodeID
-                End If
-                Return Nothing
-            ElseIf LKExamSessionApplicantViewModel IsNot Nothing Then
-                Return LKExamSessionApplicantViewModel.GetValue(Of Guid?)("DiscountCodeID")
-            Else
-                Return Nothing
-            End If
-        End Get
-        Set(value As Guid?)
-            If Me.ItemModel IsNot Nothing Then
-                Dim OldValue = Me.ItemModel.DiscountCodeID
-                Dim _propChanged = Me.ChangePropertyValue(Me.ItemModel.DiscountCodeID, value, "DiscountCodeID")
-                If _propChanged = True Then
-                    RaisePropertyChanged("DiscountCodeID")
-                    ' In list view DiscountCodeID_Visible depends on HasValue, so it is
-                    ' refreshed together with the value.
-                    RaisePropertyChanged("DiscountCodeID_Visible")
-                    RaisePropertyChanged("DiscountCodeID_DiscountCodeIDLK")
-                End If
-                Me.ItemModel.MarkAsModified()
-                If Attached Then ParentCollection.Modified = True
-                Modified = True
-                PropertyModified("DiscountCodeID", OldValue, True)
-            End If
 
-        End Set
-    End Property
-
-    Public Overrides ReadOnly Property DiscountCodeID_Label As String
-        Get
-            Dim LabelDsc As String = ""
-            If UserGetLabelDsc("DiscountCodeID", LabelDsc) = False Then
-                LabelDsc = XperiosLanguage.GetLanguageString("DiscountCodeID", "Discount Code ID")
-            End If
-            Return LabelDsc
-        End Get
-    End Property
 
     Public Overrides Property DiscountCodeID_IsChecked As Boolean
         Get
@@ -408,63 +245,12 @@ Partial Public Class ExamSessionApplicantViewModel
         End Get
     End Property
 
-    Public Overrides ReadOnly Property DiscountCodeID_ToolTip As String
-        Get
-            Dim ToolTipText As String = Me.UserDefinedToolTip("DiscountCodeID")
-            If ToolTipText = "" Then
-                ToolTipText = ""
-            End If
-            Return ToolTipText
-        End Get
-    End Property
 
 #End Region
 
 #Region "DiscountDsc"
 
-    Public Overrides Property DiscountDsc As String
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return "(DiscountDsc Value)"
-            ElseIf Me.ItemModel IsNot Nothing Then
-                Return Me.ItemModel.DiscountDsc
-            ElseIf LKExamSessionApplicantViewModel IsNot Nothing Then
-                Return LKExamSessionApplicantViewModel.GetValue(Of String)("DiscountDsc")
-            Else
-                Return Nothing
-            End If
-        End Get
-        Set(value As String)
-            ' Assigning Nothing is ignored: the description is not cleared, no event is raised
-            ' and nothing is marked modified. Any non-Nothing string, "" included, reaches
-            ' ItemModel.
-            If value IsNot Nothing Then
-                If Me.ItemModel IsNot Nothing Then
-                    Dim OldValue = Me.ItemModel.DiscountDsc
-                    Dim _propChanged = Me.ChangePropertyValue(Me.ItemModel.DiscountDsc, value, "DiscountDsc")
-                    If _propChanged = True Then
-                        RaisePropertyChanged("DiscountDsc")
-                    End If
-                    Me.ItemModel.MarkAsModified()
-                    If Attached Then ParentCollection.Modified = True
-                    Modified = True
-                    PropertyModified("DiscountDsc", OldValue, True)
-                End If
-            End If
-        End Set
-    End Property
 
-    Public Overrides ReadOnly Property DiscountDsc_Label As String
-        Get
-            Dim LabelDsc As String = ""
-            If UserGetLabelDsc("DiscountDsc", LabelDsc) = False Then
-                ' The fallback text is the same as the Discount label's. The two labels can
-                ' only differ through a user label or the language strings.
-                LabelDsc = XperiosLanguage.GetLanguageString("DiscountDsc", "Discount")
-            End If
-            Return LabelDsc
-        End Get
-    End Property
 
     Public Overrides ReadOnly Property DiscountDsc_Visible As Boolean
         Get
@@ -491,120 +277,15 @@ Partial Public Class ExamSessionApplicantViewModel
         End Get
     End Property
 
-    Public Overrides ReadOnly Property DiscountDsc_ToolTip As String
-        Get
-            Dim ToolTipText As String = Me.UserDefinedToolTip("DiscountDsc")
-            If ToolTipText = "" Then
-                ToolTipText = ""
-            End If
-            Return ToolTipText
-        End Get
-    End Property
 
 #End Region
 
 #Region "ExamCentre"
 
-    <VSEditor("tblExamSessionApplicant", "ExamCentre")>
-    Public Property ExamCentre As Guid?
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            ElseIf Me.ItemModel IsNot Nothing Then
-                ' Once ItemModel is bound, a missing centre stays Nothing here. The lookup
-                ' view model is never used as a fallback.
-                If Me.ItemModel.ExamCentre.HasValue Then
-                    Return Me.ItemModel.ExamCentre
-                End If
-                Return Nothing
-            ElseIf LKExamSessionApplicantViewModel IsNot Nothing Then
-                Return LKExamSessionApplicantViewModel.GetValue(Of Guid?)("ExamCentre")
-            Else
-                Return Nothing
-            End If
-        End Get
-        Set(value As Guid?)
-            If Me.ItemModel IsNot Nothing Then
-                Dim OldValue = Me.ItemModel.ExamCentre
-                Dim _propChanged = Me.ChangePropertyValue(Me.ItemModel.ExamCentre, value, "ExamCentre")
-                If _propChanged = True Then
-                    RaisePropertyChanged("ExamCentre")
-                    RaisePropertyChanged("ExamCentre_Visible")
-                    RaisePropertyChanged("ExamCentre_ExamCentreLK")
-                End If
-                Me.ItemModel.MarkAsModified()
-                If Attached Then ParentCollection.Modified = True
-                Modified = True
-                PropertyModified("ExamCentre", OldValue, True)
-            End If
 
-        End Set
-    End Property
 
-    Public ReadOnly Property ExamCentre_Label As String
-        Get
-            Dim LabelDsc As String = ""
-            If UserGetLabelDsc("ExamCentre", LabelDsc) = False Then
-                LabelDsc = XperiosLanguage.GetLanguageString("ExamCentre", "Exam Centre")
-            End If
-            Return LabelDsc
-        End Get
-    End Property
 
-    Public Property ExamCentre_IsChecked As Boolean
-        Get
-            Return Me.ExamCentre.HasValue
-        End Get
-        Set(value As Boolean)
-            Dim _oldIsChecked = Me.ExamCentre.HasValue
-            If value = False Then
-                Me.ExamCentre = Nothing
-            ElseIf AvailableExamBoardCentreLK.Count = 0 Then
-                BaseViewModel.DisplayMessage("Select " & Me.ExamCentre_Label, "No 'Exam Board Centres' found. Please close this form and define at least one 'Exam Board Centre' in order to select this option")
-            Else
-                ' When entries exist, checking the box selects the first one in
-                ' AvailableExamBoardCentreLK.
-                ExamCentre_ExamBoardCentreLK = AvailableExamBoardCentreLK(0)
-                RaisePropertyChanged("ExamCentre_ExamBoardCentreLK")
-            End If
-            RaisePropertyChanged("ExamCentre_IsChecked")
-            RaisePropertyChanged("ExamCentre_Visible")
-            PropertyModified("ExamCentre_IsChecked", _oldIsChecked, True)
-        End Set
-    End Property
 
-    Public ReadOnly Property ExamCentre_Visible As Boolean
-        Get
-            Select Case Me.UserCodeCheckVisibility("ExamCentre")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Invisible
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Automatic
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.ListView Then
-                        If Me.ExamCentre.HasValue = False Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
-
-    Public ReadOnly Property ExamCentre_ToolTip As String
-        Get
-            Dim ToolTipText As String = Me.UserDefinedToolTip("ExamCentre")
-            If ToolTipText = "" Then
-                ToolTipText = ""
-            End If
-            Return ToolTipText
-        End Get
-    End Property
 
 #End Region
 

@@ -8,7 +8,6 @@ Imports Tortenix.Xperios.Shared.ViewModels
 #End Region
 
 Partial Public Class ExamSessionApplicantViewModel
-    Inherits PupilActivityViewModel
 
 #Region "AccompanistCost"
 
@@ -907,31 +906,6 @@ Partial Public Class ExamSessionApplicantViewModel
 #End Region
 
 #Region "Booker"
-    ''' <summary>
-    ''' get Booker
-    ''' </summary>
-    <VSEditor("tblExamSessionApplicant", "Booker")>
-    Public Overrides ReadOnly Property Booker As System.Nullable(Of Guid)
-        Get
-            ' Read-only with no setter, so the booker cannot be edited or change-tracked
-            ' through this view model.
-            If Bootstrapper.IsDesignMode Then
-                Return (Guid.Parse("00000000-0000-0000-0000-000000000000"))
-            ElseIf ItemModel IsNot Nothing Then
-                If (ItemModel.Booker.HasValue) Then
-                    Return (ItemModel.Booker)
-                Else
-                    Return Nothing
-                End If
-            ElseIf LKExamSessionApplicantViewModel IsNot Nothing Then
-                ' With no wrapped model, the booker is read by field name from the lookup view
-                ' model.
-                Return (LKExamSessionApplicantViewModel.GetValue(Of System.Nullable(Of Guid))("Booker"))
-            Else
-                Return Nothing
-            End If
-        End Get
-    End Property
 
 #End Region
 

@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class ExamSessionApplicantViewModel
-  Inherits PupilActivityViewModel
 
   ''' <summary>
   ''' Screen-side view of one exam-session applicant. Each field reads from ItemModel when present,
@@ -650,24 +649,6 @@ Partial Public Class ExamSessionApplicantViewModel
         res = ""
       End If
       Return res
-    End Get
-  End Property
-  ''' <summary>
-  ''' Read-only here, so the invoice link can change only through ItemModel or the lookup view
-  ''' model.
-  ''' </summary>
-  Public Overrides ReadOnly Property InvoiceTransID() As System.Nullable(Of Guid)
-    Get
-      If Bootstrapper.IsDesignMode Then
-        Return New System.Nullable(Of Guid)(Guid.Parse("00000000-0000-0000-0000-000000000000"))
-      End If
-
-      If ItemModel IsNot Nothing Then
-        If ItemModel.InvoiceTransID IsNot Nothing Then Return ItemModel.InvoiceTransID
-      Else
-        If LKExamSessionApplicantViewModel IsNot Nothing Then Return LKExamSessionApplicantViewModel.GetValue(Of System.Nullable(Of Guid))("InvoiceTransID")
-      End If
-      Return Nothing
     End Get
   End Property
 End Class

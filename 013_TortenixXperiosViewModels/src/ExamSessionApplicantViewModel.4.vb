@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ExamSessionApplicantViewModel
-  Inherits PupilActivityViewModel
 
   Public Overrides Property Tags As String
     Get

@@ -10,7 +10,6 @@ Imports Tortenix.Xperios.Models
 Imports System.Threading
 
 Partial Public Class ExamSessionApplicantViewModel
-    Inherits PupilActivityViewModel
 
 
 #Region " Property declarations "

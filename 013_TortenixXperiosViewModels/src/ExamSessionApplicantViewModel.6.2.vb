@@ -4,69 +4,10 @@ Imports Tortenix.Xperios.Shared.ViewModels
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ExamSessionApplicantViewModel
-  Inherits PupilActivityViewModel
 
 #Region "Properties, Binding and Label Support"
 
-  ''' <summary>
-  ''' User-defined tooltip text, or empty when none is set.
-  ''' </summary>
-  Public Overrides ReadOnly Property MultiDiscountValue_ToolTip As String
-    Get
-      MultiDiscountValue_ToolTip = UserDefinedToolTip("MultiDiscountValue")
-      If MultiDiscountValue_ToolTip = "" Then
-        MultiDiscountValue_ToolTip = ""
-      End If
-    End Get
-  End Property
 
-  Public Overrides Property Narrative As String
-    Get
-      ' The design surface gets a fixed placeholder, so no model or lookup is read at design
-      ' time.
-      If Bootstrapper.IsDesignMode Then
-        Narrative = "(Narrative Value)"
-      Else
-        ' Precedence: the loaded ItemModel wins, then the lookup view model, otherwise Nothing.
-        If ItemModel IsNot Nothing Then
-          Narrative = ItemModel.Narrative
-        ElseIf LKExamSessionApplicantViewModel IsNot Nothing Then
-          Narrative = LKExamSessionApplicantViewModel.GetValue(Of String)("Narrative")
-        Else
-          Narrative = Nothing
-        End If
-      End If
-    End Get
-    Set(value As String)
-      ' A Nothing value is ignored, so a binding cannot clear this field to Nothing. Assignments
-      ' also do nothing when there is no ItemModel, so a row backed only by
-      ' LKExamSessionApplicantViewModel is read-only here.
-      If Not value Is Nothing AndAlso ItemModel IsNot Nothing Then
-        ' Read the old value before ChangePropertyValue updates the model, so PropertyModified
-        ' receives the prior value.
-        Dim oldValue As String = ItemModel.Narrative
-        If ChangePropertyValue(Of String)(ItemModel.Narrative, value, "Narrative") Then
-          RaisePropertyChanged("Narrative")
-        End If
-        ' These run even when ChangePropertyValue reports no change, so assigning the current
-        ' value still marks the item, the row and the parent collection as modified.
-        ItemModel.MarkAsModified()
-        ' ParentCollection is only touched while Attached, so a detached item can be edited
-        ' without a collection.
-        If Attached Then ParentCollection.Modified = True
-        Modified = True
-        PropertyModified("Narrative", oldValue, True)
-      End If
-    End Set
-  End Property
-  Public Overrides ReadOnly Property Narrative_Label As String
-    Get
-      Narrative_Label = ""
-      ' UserGetLabelDsc fills the label when the user has customised it. Otherwise the language
-      ' string is used, with the English text as its default.
-      If Not UserGetLabelDsc("Narrative", Narrative_Label) Then Narrative_Label = XperiosLanguage.GetLanguageString("Narrative", "Narrative")
-    End Get
-  End Property
 
   Public Overrides ReadOnly Property Narrative_Visible As Boolean
     Get
@@ -95,48 +36,7 @@ Partial Public Class ExamSessionApplicantViewModel
     End Get
   End Property
 
-  Public Overrides ReadOnly Property Narrative_ToolTip As String
-    Get
-      Narrative_ToolTip = UserDefinedToolTip("Narrative")
-      If Narrative_ToolTip = "" Then
-        Narrative_ToolTip = ""
-      End If
-    End Get
-  End Property
 
-  Public Overrides Property Notes As String
-    Get
-      If Bootstrapper.IsDesignMode Then
-        Notes = "(Notes Value)"
-      Else
-        If ItemModel IsNot Nothing Then
-          Notes = ItemModel.Notes
-        ElseIf LKExamSessionApplicantViewModel IsNot Nothing Then
-          Notes = LKExamSessionApplicantViewModel.GetValue(Of String)("Notes")
-        Else
-          Notes = Nothing
-        End If
-      End If
-    End Get
-    Set(value As String)
-      If Not value Is Nothing AndAlso ItemModel IsNot Nothing Then
-        Dim oldValue As String = ItemModel.Notes
-        If ChangePropertyValue(Of String)(ItemModel.Notes, value, "Notes") Then
-          RaisePropertyChanged("Notes")
-        End If
-        ItemModel.MarkAsModified()
-        If Attached Then ParentCollection.Modified = True
-        Modified = True
-        PropertyModified("Notes", oldValue, True)
-      End If
-    End Set
-  End Property
-  Public Overrides ReadOnly Property Notes_Label As String
-    Get
-      Notes_Label = ""
-      If Not UserGetLabelDsc("Notes", Notes_Label) Then Notes_Label = XperiosLanguage.GetLanguageString("Notes", "Notes")
-    End Get
-  End Property
 
   Public Overrides ReadOnly Property Notes_Visible As Boolean
     Get
@@ -161,186 +61,13 @@ Partial Public Class ExamSessionApplicantViewModel
     End Get
   End Property
 
-  Public Overrides ReadOnly Property Notes_ToolTip As String
-    Get
-      Notes_ToolTip = UserDefinedToolTip("Notes")
-      If Notes_ToolTip = "" Then
-        Notes_ToolTip = ""
-      End If
-    End Get
-  End Property
 
-  ''' <summary>
-  ''' The editor attribute caps this field at 4 characters. The value is kept and stored as a
-  ''' string, not as a date.
-  ''' </summary>
-  <VSEditor("tblExamSessionApplicant", "PrerequisiteDate", MaxLength:=4)> Public Property PrerequisiteDate As String
-    Get
-      If Bootstrapper.IsDesignMode Then
-        PrerequisiteDate = "(PrerequisiteDate Value)"
-      Else
-        If ItemModel IsNot Nothing Then
-          PrerequisiteDate = ItemModel.PrerequisiteDate
-        ElseIf LKExamSessionApplicantViewModel IsNot Nothing Then
-          PrerequisiteDate = LKExamSessionApplicantViewModel.GetValue(Of String)("PrerequisiteDate")
-        Else
-          PrerequisiteDate = Nothing
-        End If
-      End If
-    End Get
-    Set(value As String)
-      If Not value Is Nothing AndAlso ItemModel IsNot Nothing Then
-        Dim oldValue As String = ItemModel.PrerequisiteDate
-        If ChangePropertyValue(Of String)(ItemModel.PrerequisiteDate, value, "PrerequisiteDate") Then
-          RaisePropertyChanged("PrerequisiteDate")
-        End If
-        ItemModel.MarkAsModified()
-        If Attached Then ParentCollection.Modified = True
-        Modified = True
-        PropertyModified("PrerequisiteDate", oldValue, True)
-      End If
-    End Set
-  End Property
-  Public ReadOnly Property PrerequisiteDate_Label As String
-    Get
-      PrerequisiteDate_Label = ""
-      If Not UserGetLabelDsc("PrerequisiteDate", PrerequisiteDate_Label) Then PrerequisiteDate_Label = XperiosLanguage.GetLanguageString("PrerequisiteDate", "Prerequisite Date")
-    End Get
-  End Property
 
-  Public ReadOnly Property PrerequisiteDate_Visible As Boolean
-    Get
-      PrerequisiteDate_Visible = False
-      Select Case UserCodeCheckVisibility("PrerequisiteDate")
-        Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-          PrerequisiteDate_Visible = False
-        Case TortenixCoreEnums.CheckVisibilityEnum.Show
-          PrerequisiteDate_Visible = True
-        Case TortenixCoreEnums.CheckVisibilityEnum.Enabled
-          Select Case ViewMode
-            Case TortenixCoreEnums.ViewModeEnum.Browsing
-              If PrerequisiteDate = "" Then
-                PrerequisiteDate_Visible = False
-              Else
-                PrerequisiteDate_Visible = True
-              End If
-            Case Else
-              PrerequisiteDate_Visible = True
-          End Select
-      End Select
-    End Get
-  End Property
 
-  Public ReadOnly Property PrerequisiteDate_ToolTip As String
-    Get
-      PrerequisiteDate_ToolTip = UserDefinedToolTip("PrerequisiteDate")
-      If PrerequisiteDate_ToolTip = "" Then
-        PrerequisiteDate_ToolTip = ""
-      End If
-    End Get
-  End Property
 
-  <VSEditor("tblExamSessionApplicant", "PrerequisiteResult")> Public Property PrerequisiteResult As Boolean
-    Get
-      ' Design mode and the no-source case both report False.
-      If Bootstrapper.IsDesignMode Then
-        PrerequisiteResult = False
-      Else
-        If ItemModel IsNot Nothing Then
-          PrerequisiteResult = ItemModel.PrerequisiteResult
-        ElseIf LKExamSessionApplicantViewModel IsNot Nothing Then
-          PrerequisiteResult = LKExamSessionApplicantViewModel.GetValue(Of Boolean)("PrerequisiteResult")
-        Else
-          PrerequisiteResult = False
-        End If
-      End If
-    End Get
-    Set(value As Boolean)
-      ' Boolean, Guid? and Decimal setters take any value, including Nothing for Guid?, as long
-      ' as an ItemModel exists.
-      If Not ItemModel Is Nothing Then
-        Dim oldValue As Boolean = ItemModel.PrerequisiteResult
-        If ChangePropertyValue(Of Boolean)(ItemModel.PrerequisiteResult, value, "PrerequisiteResult") Then
-          RaisePropertyChanged("PrerequisiteResult")
-        End If
-        ItemModel.MarkAsModified()
-        If Attached Then ParentCollection.Modified = True
-        Modified = True
-        PropertyModified("PrerequisiteResult", oldValue, True)
-      End If
-    End Set
-  End Property
-  Public ReadOnly Property PrerequisiteResult_Label As String
-    Get
-      PrerequisiteResult_Label = ""
-      If Not UserGetLabelDsc("PrerequisiteResult", PrerequisiteResult_Label) Then PrerequisiteResult_Label = XperiosLanguage.GetLanguageString("PrerequisiteResult", "Prerequisite Result")
-    End Get
-  End Property
 
-  Public ReadOnly Property PrerequisiteResult_Visible As Boolean
-    Get
-      PrerequisiteResult_Visible = False
-      Select Case UserCodeCheckVisibility("PrerequisiteResult")
-        Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-          PrerequisiteResult_Visible = False
-        Case TortenixCoreEnums.CheckVisibilityEnum.Show
-          PrerequisiteResult_Visible = True
-        Case TortenixCoreEnums.CheckVisibilityEnum.Enabled
-          ' With no Browsing case, Enabled always shows this field. A False result stays visible
-          ' while browsing because a Boolean has no empty state to hide on.
-          Select Case ViewMode
-            Case Else
-              PrerequisiteResult_Visible = True
-          End Select
-      End Select
-    End Get
-  End Property
 
-  Public ReadOnly Property PrerequisiteResult_ToolTip As String
-    Get
-      PrerequisiteResult_ToolTip = UserDefinedToolTip("PrerequisiteResult")
-      If PrerequisiteResult_ToolTip = "" Then
-        PrerequisiteResult_ToolTip = ""
-      End If
-    End Get
-  End Property
 
-  Public Overrides Property PupilID As Guid?
-    Get
-      If Bootstrapper.IsDesignMode Then
-        PupilID = Guid.Parse("00000000-0000-0000-0000-000000000000")
-      Else
-        If ItemModel IsNot Nothing Then
-          ' A missing pupil stays Nothing rather than becoming a default Guid.
-          If ItemModel.PupilID Is Nothing Then
-            PupilID = Nothing
-          Else
-            PupilID = ItemModel.PupilID
-          End If
-        ElseIf LKExamSessionApplicantViewModel IsNot Nothing Then
-          PupilID = LKExamSessionApplicantViewModel.GetValue(Of Guid?)("PupilID")
-        Else
-          PupilID = Nothing
-        End If
-      End If
-    End Get
-    Set(value As Guid?)
-      If Not ItemModel Is Nothing Then
-        Dim oldValue As Guid? = ItemModel.PupilID
-        If ChangePropertyValue(Of Guid?)(ItemModel.PupilID, value, "PupilID") Then
-          ' PupilID_Visible and PupilID_PupilIDLK read PupilID, so they are re-raised whenever
-          ' it changes.
-          RaisePropertyChanged("PupilID")
-          RaisePropertyChanged("PupilID_Visible")
-          RaisePropertyChanged("PupilID_PupilIDLK")
-        End If
-        ItemModel.MarkAsModified()
-        If Attached Then ParentCollection.Modified = True
-        Modified = True
-        PropertyModified("PupilID", oldValue, True)
-      End If
-    End Set
-  End Property
   Public Overrides ReadOnly Property PupilID_Label As String
     Get
       PupilID_Label = ""

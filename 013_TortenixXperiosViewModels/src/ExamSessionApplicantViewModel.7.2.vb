@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.Shared.ViewModels
 
 
 Partial Public Class ExamSessionApplicantViewModel
-    Inherits PupilActivityViewModel
 
 
 #Region " Properties "
@@ -631,48 +630,7 @@ Partial Public Class ExamSessionApplicantViewModel
         End Get
     End Property
 
-    ' ######################################################################
-    Public Overrides Property [Tags] As String
-        Get
-            If Bootstrapper.IsDesignMode Then return "(Tags Value)"
 
-        ' Try Direct ItemModel
-            If ItemModel IsNot Nothing Then Return ItemModel.Tags
-        
-        ' Try Linked
-            If LKExamSessionApplicantViewModel IsNot Nothing Then Return LKExamSessionApplicantViewModel.GetValue(Of String)("Tags")
-    
-            Return Nothing
-        End Get
-
-        Set(ByVal value As String)
-            ' Assigning Nothing is ignored, so Tags can be cleared only by assigning an empty
-            ' string.
-            If Value is Nothing Then Return
-            If ItemModel Is Nothing Then  Return
-    
-            Dim oldValue = ItemModel.Tags
-            ' Tags has no formatted companion, so only Tags itself is notified.
-            If ChangePropertyValue(Of String)(ItemModel.Tags, value, "Tags") Then RaisePropertyChanged("Tags")
-
-            ItemModel.MarkAsModified()
-            If Me.Attached Then ParentCollection.Modified = True
-            Modified = True
-            PropertyModified("Tags", oldValue, True)
-        End Set
-    End Property
-
-    ' ######################################################################
-    Public Overrides ReadOnly property Tags_Label as String
-        Get
-            Dim msg As String = ""
-            If Not UserGetLabelDsc("Tags", msg) Then
-                msg =  XperiosLanguage.GetLanguageString("Tags", "Tags" )
-            End If
-    
-            Return msg
-        End Get
-    End Property
 
     ' ######################################################################
     Public Overrides ReadOnly property Tags_Visible as Boolean
@@ -696,86 +654,10 @@ Partial Public Class ExamSessionApplicantViewModel
         End Get
     End Property
     
-    ' ######################################################################
-    Public Overrides ReadOnly property Tags_ToolTip as String
-        Get
-            Dim msg As String = UserDefinedToolTip("Tags")
-            If msg = "" Then
-                msg =  ""
-            End If
-    
-            Return msg
-        End Get
-    End Property
 
-    ' ######################################################################
-    <VSEditor("tblExamSessionApplicant", "TeacherGivenPermission")>
-    Public Property [TeacherGivenPermission] As Boolean
-        Get
-            If Bootstrapper.IsDesignMode Then Return False
 
-        ' Try Direct ItemModel
-            If ItemModel IsNot Nothing Then Return ItemModel.TeacherGivenPermission
-        
-        ' Try Linked
-            If LKExamSessionApplicantViewModel IsNot Nothing Then Return LKExamSessionApplicantViewModel.GetValue(Of Boolean)("TeacherGivenPermission")
-    
-            ' Return Nothing from a Boolean property yields False.
-            Return Nothing
-        End Get
 
-        Set(ByVal value As Boolean)
-            If ItemModel Is Nothing Then  Return
-    
-            Dim oldValue = ItemModel.TeacherGivenPermission
-            If ChangePropertyValue(Of Boolean)(ItemModel.TeacherGivenPermission, value, "TeacherGivenPermission") Then RaisePropertyChanged("TeacherGivenPermission")
 
-            ItemModel.MarkAsModified()
-            If Me.Attached Then ParentCollection.Modified = True
-            Modified = True
-            PropertyModified("TeacherGivenPermission", oldValue, True)
-        End Set
-    End Property
-
-    ' ######################################################################
-    Public ReadOnly Property TeacherGivenPermission_Label As String
-        Get
-            Dim vl As String = ""
-            If Not UserGetLabelDsc("TeacherGivenPermission", vl) Then vl = XperiosLanguage.GetLanguageString("TeacherGivenPermission", "Teacher Given Permission" )
-            Return vl
-        End Get
-    End Property
-
-    ' ######################################################################
-    Public ReadOnly Property TeacherGivenPermission_Visible As Boolean
-        Get
-
-            Select Case UserCodeCheckVisibility("TeacherGivenPermission")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Always : Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Never : Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Default
-                    ' Edit mode applies no hide rule here, so under Default the flag shows even
-                    ' when it is False.
-                    If ViewMode = ViewModeEnum.Edit Then
-
-                    End If
-
-                    Return True
-            End Select
-
-            Return False
-        End Get
-    End Property
-
-    ' ######################################################################
-    Public ReadOnly Property TeacherGivenPermission_ToolTip As String
-        Get
-            Dim vl As String = UserDefinedToolTip("TeacherGivenPermission")
-            If vl = "" Then vl = ""
-
-            Return vl
-        End Get
-    End Property
 
 
 #End Region

@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Models.UI
 Imports VelneNor.SDKCore
 
 Partial Public Class ExamSessionApplicantViewModel
-    Inherits PupilActivityViewModel
 
     ''' <summary>
     ''' Every field here follows one pattern: a value, an optional _Formatted text, a _Label

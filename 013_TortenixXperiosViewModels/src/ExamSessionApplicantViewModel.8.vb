@@ -1,7 +1,6 @@
 #Region "TASK - ExamSessionApplicant"
 
     Partial Public Class ExamSessionApplicantViewModel
-        Inherits PupilActivityViewModel
 
 #Region "TblContact.Debtor"
 

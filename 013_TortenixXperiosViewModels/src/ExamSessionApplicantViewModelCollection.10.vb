@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class ExamSessionApplicantViewModelCollection
-    Inherits BaseListViewModel(Of ExamSessionApplicantViewModel, ExamSessionApplicantViewModelCollection)
 
 #Region "Lookup By X Data-Loader Functions"
 

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ExamSessionApplicantViewModelCollection
-    Inherits CollectionViewModelBase(Of IPupilActivityViewModel)
 
     Public Async Function GetLookupByVATCodeAsync(VATCode As Guid, Optional ClearList As Boolean = True) As Task(Of ServerReplyContext)
         ' The list is cleared before the server call, so a failed reply still leaves it empty

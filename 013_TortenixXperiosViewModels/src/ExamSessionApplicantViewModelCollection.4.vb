@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ExamSessionApplicantViewModelCollection
-    Inherits ViewModelCollection(Of ExamSessionApplicantModel)
 
     ''' <summary>
     ''' Fetches applicants by first bursary, loads them using the caller's ClearList choice,

@@ -5,7 +5,6 @@ Imports System
 
 
 Partial Public Class ExamSessionApplicantViewModelCollection
-    Inherits DataModelViewCollectionBase(Of ExamSessionApplicantModel, ExamSessionApplicantModelCollection, ExamSessionApplicantViewModel)
 
     ''' <summary>
     ''' Each query below follows the same steps: fetch by one key, load the list, then load the

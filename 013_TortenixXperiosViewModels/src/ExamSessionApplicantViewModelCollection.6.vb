@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ExamSessionApplicantViewModelCollection
-    Inherits ViewModelCollectionBase
 
     ''' <summary>
     ''' Loads applicants for one exam session grade. The three methods below repeat these steps

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ExamSessionApplicantViewModelCollection
-    Inherits ExamSessionApplicantViewModelCollectionBase
 
     ''' <summary>
     ''' Fetches the applicants for one additional information form and loads them into this

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ExamSessionApplicantViewModelCollection
-    Inherits XperiosViewModelCollectionBase(Of ExamSessionApplicantViewModel, ExamSessionApplicantModel)
 
 
     Public Async Function GetItemsBySubsidyAsync(ByVal Subsidy As Guid, Optional ByVal ClearList As Boolean = False) As Task(Of ServerModelListReplyContext(Of ExamSessionApplicantModel))

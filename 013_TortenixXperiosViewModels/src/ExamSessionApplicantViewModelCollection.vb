@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ExamSessionApplicantViewModelCollection
-    Inherits ListOfLKModelViewModel(Of ExamSessionApplicantModel, ExamSessionApplicantProxy, LKExamSessionApplicantViewModel)
     ''' <summary>
     ''' Holds applicant rows loaded by exam session or by exam session grade, and supplies their
     ''' column and section labels. The constructor only passes its arguments on to the base list;

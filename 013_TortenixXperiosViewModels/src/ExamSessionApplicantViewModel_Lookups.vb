@@ -5,45 +5,6 @@ Imports Tortenix.Xperios.Models
 Partial Public Class ExamSessionApplicantViewModel
 
 #Region "Looked Up By (Booker_ContactLK)"
-  Public Property Booker_ContactLK() As LKContactViewModel
-    Get
-      Return Me.m_Booker_ContactLK
-    End Get
-    Set(ByVal Value As LKContactViewModel)
-
-      ' Assigning the same instance is a no-op and raises no change events. Booker_DisplayName
-      ' is raised as well because it depends on this lookup.
-      If Me.m_Booker_ContactLK Is Value Then Exit Property
-      Me.m_Booker_ContactLK = Value
-      Me.RaisePropertyChanged("Booker_ContactLK")
-      Me.RaisePropertyChanged("Booker_DisplayName")
-
-    End Set
-  End Property
-  Public Async Function EnsureBooker_ContactLKLoadedAsync() As System.Threading.Tasks.Task
-    ' The cached lookup is kept unless its ID differs from Booker. If either side is Nothing,
-    ' the comparison yields Nothing, which counts as a match and skips the reload. When nothing
-    ' is cached, Booker must hold a value, since .Value on an empty nullable throws.
-    If Me.m_Booker_ContactLK IsNot Nothing AndAlso Not (Me.m_Booker_ContactLK.ID <> Me.Booker).GetValueOrDefault() Then Exit Function
-    Dim contact_contactproxy As New DataProxy.ContactProxy(Me.UseMaster, False)
-    ' Better practice to get the ENTIRE record from the related 'post' table.
-    Dim contact_lkcontact_modelreplycontext As ServerLKModelReplyContext(Of LKContactModel) = Await contact_contactproxy.ContactLookupItemAsync(Me.Booker.Value)
-
-    ' On failure the previous lookup, if any, is left in place and no change events are raised.
-    If Not contact_lkcontact_modelreplycontext.Success Then
-      ' Failed to lookup contact.  Report error.
-      DisplayErrorMessage("Lookup Contact", contact_lkcontact_modelreplycontext.ErrorContext, Nothing)
-    Else
-      ' The backing field is set directly rather than through the setter, so both change events
-      ' are raised by hand. LookupPopulated is called only after the model is attached.
-      Me.m_Booker_ContactLK = New LKContactViewModel
-      Me.m_Booker_ContactLK.LKContactModel = contact_lkcontact_modelreplycontext.Model
-      Me.RaisePropertyChanged("Booker_ContactLK")
-      Me.RaisePropertyChanged("Booker_DisplayName")
-      Me.LookupPopulated("Booker_ContactLK")
-    End If
-
-  End Function
 #End Region
 
 #Region "Looked Up By (Debtor_DebtorLK)"
@@ -87,17 +48,6 @@ End Function
 
 #Region "Looked Up By (InvoiceTransID_DLInvoiceLK)"
 Public m_InvoiceTransID_DLInvoiceLK As LKInvoiceViewModel
-  Public Property InvoiceTransID_DLInvoiceLK() As LKInvoiceViewModel
-    Get
-      Return Me.m_InvoiceTransID_DLInvoiceLK
-    End Get
-    Set(ByVal value As LKInvoiceViewModel)
-      ' Assigning the same instance raises no event.
-      If Me.m_InvoiceTransID_DLInvoiceLK Is value Then Exit Property
-      Me.m_InvoiceTransID_DLInvoiceLK = value
-      Me.RaisePropertyChanged(NameOf(InvoiceTransID_DLInvoiceLK))
-    End Set
-  End Property
 
   Public Async Function LoadInvoiceTransID_DLInvoiceLKAsync() As System.Threading.Tasks.Task
     Await Me.EnsureInvoiceTransID_DLInvoiceLKLoadedAsync()
@@ -106,18 +56,6 @@ Public m_InvoiceTransID_DLInvoiceLK As LKInvoiceViewModel
 
 #Region "Looked Up By (ExamSessionGrade_ExamSessionGradeLK)"
   Private m_ExamSessionGrade_ExamSessionGradeLK As LKExamSessionGradeViewModel
-  Public Property ExamSessionGrade_ExamSessionGradeLK() As LKExamSessionGradeViewModel
-    Get
-      Return Me.m_ExamSessionGrade_ExamSessionGradeLK
-    End Get
-    Set(ByVal Value As LKExamSessionGradeViewModel)
-
-      If Me.m_ExamSessionGrade_ExamSessionGradeLK Is Value Then Exit Property
-      Me.m_ExamSessionGrade_ExamSessionGradeLK = Value
-      Me.RaisePropertyChanged("ExamSessionGrade_ExamSessionGradeLK")
-
-    End Set
-  End Property
 
   Public Async Function LoadExamSessionGrade_ExamSessionGradeLKAsync() As System.Threading.Tasks.Task
     Await Me.EnsureExamSessionGrade_ExamSessionGradeLKLoadedAsync()
@@ -127,18 +65,6 @@ Public m_InvoiceTransID_DLInvoiceLK As LKInvoiceViewModel
 
 #Region "Looked Up By (ExamSessionTimeSlot_ExamSessionTimeSlotLK)"
   Private m_ExamSessionTimeSlot_ExamSessionTimeSlotLK As LKExamSessionTimeSlotViewModel
-  Public Property ExamSessionTimeSlot_ExamSessionTimeSlotLK() As LKExamSessionTimeSlotViewModel
-    Get
-      Return Me.m_ExamSessionTimeSlot_ExamSessionTimeSlotLK
-    End Get
-    Set(ByVal Value As LKExamSessionTimeSlotViewModel)
-
-      If Me.m_ExamSessionTimeSlot_ExamSessionTimeSlotLK Is Value Then Exit Property
-      Me.m_ExamSessionTimeSlot_ExamSessionTimeSlotLK = Value
-      Me.RaisePropertyChanged("ExamSessionTimeSlot_ExamSessionTimeSlotLK")
-
-    End Set
-  End Property
 
   Public Async Function LoadExamSessionTimeSlot_ExamSessionTimeSlotLKAsync() As System.Threading.Tasks.Task
     Await Me.EnsureExamSessionTimeSlot_ExamSessionTimeSlotLKLoadedAsync()
@@ -148,18 +74,6 @@ Public m_InvoiceTransID_DLInvoiceLK As LKInvoiceViewModel
 
 #Region "Looked Up By (PupilID_PupilLK)"
   Private m_PupilID_PupilLK As LKPupilViewModel
-  Public Property PupilID_PupilLK() As LKPupilViewModel
-    Get
-      Return Me.m_PupilID_PupilLK
-    End Get
-    Set(ByVal Value As LKPupilViewModel)
-
-      If Me.m_PupilID_PupilLK Is Value Then Exit Property
-      Me.m_PupilID_PupilLK = Value
-      Me.RaisePropertyChanged("PupilID_PupilLK")
-
-    End Set
-  End Property
 
   Public Async Function LoadPupilID_PupilLKAsync() As System.Threading.Tasks.Task
     Await Me.EnsurePupilID_PupilLKLoadedAsync()

@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ExamSessionViewModel
-  Inherits RecordCardBaseViewModel(Of ExamSessionModel)
   Implements IPupilActivityParentViewModel, IActivityServiceViewModel 'J22444
 #Region "Declarations"
 

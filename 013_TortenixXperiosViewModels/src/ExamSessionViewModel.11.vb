@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 Partial Public Class ExamSessionViewModel
-    Inherits Xperios.ViewModels.RecordCardBaseViewModel(Of ExamSessionModel)
     Implements IPupilActivityParentViewModel, IActivityServiceViewModel
 
     Public Overrides Sub InitialiseViewModel()

@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class ExamSessionViewModel
-  Inherits RecordCardBaseViewModel(Of ExamSessionModel)
   Implements IPupilActivityParentViewModel, IActivityServiceViewModel
 
 #Region "Update Support"

@@ -10,7 +10,6 @@ Imports Tortenix.Xperios.Core.DynamicFilters
 Imports Tortenix.Xperios.Core.DynamicFilters.DynamicFilteringExpressions
 
 Partial Public Class ExamSessionViewModel
-    Inherits RecordCardBaseViewModel(Of ExamSessionModel)
     Implements IPupilActivityParentViewModel
     Implements IActivityServiceViewModel
 

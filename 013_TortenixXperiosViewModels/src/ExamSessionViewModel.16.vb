@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ExamSessionViewModel
-    Inherits RecordCardBaseViewModel(Of ExamSessionModel)
     Implements IPupilActivityParentViewModel
     Implements IActivityServiceViewModel
 

@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models.TortenixCoreEnums
 
 Partial Public Class ExamSessionViewModel
-  Inherits RecordCardBaseViewModel(Of Models.ExamSessionModel)
   Implements IPupilActivityParentViewModel, IActivityServiceViewModel
 
   ''' <summary>

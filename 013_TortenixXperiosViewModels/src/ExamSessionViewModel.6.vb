@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public Class ExamSessionViewModel
-	Inherits RecordCardBaseViewModel(Of Models.ExamSessionModel)
 	Implements IPupilActivityParentViewModel
 	Implements IActivityServiceViewModel
 

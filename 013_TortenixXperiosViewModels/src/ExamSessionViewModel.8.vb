@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Core
 #End Region
 
 Partial Public Class ExamSessionViewModel
-    Inherits RecordCardBaseViewModel(Of Models.ExamSessionModel)
     Implements IPupilActivityParentViewModel
     Implements IActivityServiceViewModel
 

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class ExamSessionViewModel
-    Inherits RecordCardBaseViewModel(Of ExamSessionModel)
     Implements IPupilActivityParentViewModel, IActivityServiceViewModel
 
 #Region " Properties generated from Database Schema "

@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ExamSessionViewModel
-    Inherits RecordCardBaseViewModel(Of Models.ExamSessionModel)
     Implements IPupilActivityParentViewModel, IActivityServiceViewModel
 
 #Region "Variables"

@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public MustInherit Class PupilActivityViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' Shows the invoiced line when an invoice line ID is given; otherwise it calculates fee values

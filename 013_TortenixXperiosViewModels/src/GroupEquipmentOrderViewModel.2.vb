@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public Class GroupEquipmentOrderViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' Every visibility property follows the same order: a user override of Hide or Show always

@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class GroupEquipmentOrderViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "Field GroupMemberID_Bursary2Amt"
     ''' <summary>

@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports System.Threading
 
 Partial Public Class GroupEquipmentOrderViewModel
-    Inherits ListModifyItemBaseViewModel
 
     Public ReadOnly Property GroupMemberID_Term5InvoiceLineID_Visible As Boolean
         Get

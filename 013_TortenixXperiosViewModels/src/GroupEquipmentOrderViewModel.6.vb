@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Client
 Imports Tortenix.Xperios.Core
 
 Partial Public Class GroupEquipmentOrderViewModel
-	Inherits ListModifyItemBaseViewModel(Of Models.GroupEquipmentOrderModel)
 
 
 	Public ReadOnly Property GroupMemberID_LedgerCodeRef_Label As String

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class GroupEquipmentOrderViewModel
-    Inherits ListModifyItemBaseViewModel
 #Region "Override CRUD CODE"
     ''' <summary>
     ''' Each step runs only if the one before it succeeded, and the first failing result is

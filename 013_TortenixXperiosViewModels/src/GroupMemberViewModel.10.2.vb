@@ -2,7 +2,6 @@ Imports System.ComponentModel
 Imports Tortenix.Xperios.Core
 
 Partial Public Class GroupMemberViewModel
-    Inherits PupilActivityViewModel
 
 #Region "Term4InvoiceLineID"
 

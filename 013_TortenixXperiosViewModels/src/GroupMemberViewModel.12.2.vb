@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Core
 
 
 Partial Public Class GroupMemberViewModel
-    Inherits PupilActivityViewModel
 
     '   Term5InvoiceLineID_
 #Region "Term5InvoiceLineID_ DLInvoiceLine.Bursary2Amt"
@@ -747,82 +746,13 @@ Partial Public Class GroupMemberViewModel
             Return result
         End Get
     End Property
-    Public ReadOnly Property Term5InvoiceLineID_Discount_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Term5InvoiceLineID_Discount")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataProxy.ViewModes.View Then
-                        ' A zero discount, stored or from a missing line, is hidden in View
-                        ' mode.
-                        If Term5InvoiceLineID_Discount = Nothing Then Return False
-                        Return True
-                    Else
-                        Return True
-                    End If
-
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
 #End Region
 
     '   Term5InvoiceLineID_
 #Region "Term5InvoiceLineID_ DLInvoiceLine.DeliveryCharge"
 
-    <Core.VSEditor("tblDLInvoiceLine", "DeliveryCharge")>
-  Public ReadOnly Property Term5InvoiceLineID_DeliveryCharge As Decimal
-        Get
-            If Bootstrapper.IsDesignMode Then Return 1
-            ' A missing line reads as a zero delivery charge.
-            If Term5InvoiceLineID_DLInvoiceLineLK Is Nothing Then Return Nothing
 
-            Return Term5InvoiceLineID_DLInvoiceLineLK.DeliveryCharge
-        End Get
-    End Property
-
-    Public ReadOnly Property Term5InvoiceLineID_DeliveryCharge_Formatted As String
-        Get
-            Dim result As String = ""
-            ' Under en-GB, 4.5 shows as "£4.50".
-            If Not UserGetFormattedValue("Term5InvoiceLineID_DeliveryCharge", result) Then result = String.Format("{0:c}", Term5InvoiceLineID_DeliveryCharge)
-            Return result
-        End Get
-    End Property
-    Public ReadOnly Property Term5InvoiceLineID_DeliveryCharge_Label As String
-        Get
-            Dim result As String = ""
-            If Not UserGetLabelDsc("Term5InvoiceLineID_DeliveryCharge", result) Then result = XperiosLanguage.GetLanguageString("DeliveryCharge", "Delivery Charge")
-            Return result
-        End Get
-    End Property
-    Public ReadOnly Property Term5InvoiceLineID_DeliveryCharge_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Term5InvoiceLineID_DeliveryCharge")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataProxy.ViewModes.View Then
-                        ' A zero delivery charge is hidden in View mode. Negative charges are
-                        ' shown because only equality with 0 hides.
-                        If Term5InvoiceLineID_DeliveryCharge = Nothing Then Return False
-                        Return True
-                    Else
-                        Return True
-                    End If
-
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
 #End Region
 
@@ -883,19 +813,6 @@ Partial Public Class GroupMemberViewModel
     '   Term5InvoiceLineID_
 #Region "Term5InvoiceLineID_ DLInvoiceLine.GoodsValue"
 
-    ''' <summary>
-    ''' GoodsValue has only a value property in this section. Like the other Decimal fields, it
-    ''' reads 0 when the invoice line is missing.
-    ''' </summary>
-    <Core.VSEditor("tblDLInvoiceLine", "GoodsValue")>
-  Public ReadOnly Property Term5InvoiceLineID_GoodsValue As Decimal
-        Get
-            If Bootstrapper.IsDesignMode Then Return 1
-            If Term5InvoiceLineID_DLInvoiceLineLK Is Nothing Then Return Nothing
-
-            Return Term5InvoiceLineID_DLInvoiceLineLK.GoodsValue
-        End Get
-    End Property
 
 #End Region
 

@@ -2,7 +2,6 @@ Imports Tortenix.Core
 Imports Tortenix.Core.ViewModels
 
 Partial Public Class GroupMemberViewModel
-    Inherits PupilActivityViewModel
 
 #Region "Partial"
 
@@ -12,20 +11,6 @@ Partial Public Class GroupMemberViewModel
 
 #Region "Language"
 
-    ''' <summary>
-    ''' The label comes from the user's description when UserGetLabelDsc finds one. Otherwise it is
-    ''' the language string for the key, with the English text as default.
-    ''' </summary>
-    Public ReadOnly Property ActivityRate_OfferInstallments_Label As String
-        Get
-            Dim resultString As String = ""
-            ' resultString is filled by UserGetLabelDsc only when it returns True.
-            If Not UserGetLabelDsc("ActivityRate_OfferInstallments", resultString) Then
-                resultString = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("OfferInstallments", "Offer Installments")
-            End If
-            Return resultString
-        End Get
-    End Property
 
 #End Region
 

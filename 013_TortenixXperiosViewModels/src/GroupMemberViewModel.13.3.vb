@@ -9,7 +9,6 @@ Imports Tortenix.Xperios.Models
 ' These Models should be custom coded within expanded paritial classes
 
 Partial Public Class GroupMemberViewModel
-    Inherits PupilActivityViewModel
 
     ''' <summary>
     ''' Each field follows one pattern. The value is read from the linked

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Models
 
 Partial Public Class GroupMemberViewModel
 
-   Inherits PupilActivityViewModel
 
 #Region "Properties for Look Up table Debtor_DebtorLK"
 

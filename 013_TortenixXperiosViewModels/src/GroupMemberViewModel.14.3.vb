@@ -3,7 +3,6 @@ Imports Tortenix.Core.ViewModels
 Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class GroupMemberViewModel
-    Inherits PupilActivityViewModel
 
   ''' <summary>
   ''' Each applicant field below follows one shape. The value is read through

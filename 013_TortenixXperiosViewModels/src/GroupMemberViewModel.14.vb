@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public Class GroupMemberViewModel
-    Inherits PupilActivityViewModel
     ''' <summary>
     ''' The gift aid agreement date follows the same three-step rule as the date fields. In
     ''' standalone mode it is hidden when it is Nothing.

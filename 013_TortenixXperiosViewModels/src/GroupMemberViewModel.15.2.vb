@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public Class GroupMemberViewModel
-    Inherits PupilActivityViewModel
 
 
 #Region "Progressed From Bursary 1 "
@@ -43,308 +42,23 @@ Partial Public Class GroupMemberViewModel
             Return uResult
         End Get
     End Property
-    ''' <summary>
-    ''' BURSARY1
-    ''' </summary>
-    <VSEditor("tblGroupMember", "Bursary1")>
-    Public ReadOnly Property ProgressedFrom_Bursary1 As Guid?
-        Get
-            ' In the designer this returns a fixed non-null Guid, so HasValue is True and
-            ' ProgressedFrom_Bursary1_Visible shows the field outside Search mode.
-            If Bootstrapper.IsDesignMode = True Then
-                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Else
-                ' The null-conditional gives Nothing when ProgressedFrom_GroupMemberLK is Nothing,
-                ' so HasValue is False and the field is hidden outside Search.
-                Return Me.ProgressedFrom_GroupMemberLK?.Bursary1
-            End If
-        End Get
-    End Property
-
-    Public ReadOnly Property ProgressedFrom_Bursary1_Label As String
-        Get
-            Dim uResult As String = ""
-            ' NameOf makes the property name the key for the user's label. Renaming the property
-            ' changes the key, and existing label settings would no longer match.
-            If Not UserGetLabelDsc(NameOf(Me.ProgressedFrom_Bursary1), uResult) Then
-                ' This language string is used only when UserGetLabelDsc returns False.
-                uResult = XperiosLanguage.GetLanguageString("Bursary1", "Bursary 1")
-            End If
-            Return uResult
-        End Get
-    End Property
-
-    Public ReadOnly Property ProgressedFrom_Bursary1_Visible As Boolean
-        Get
-            Dim uResult As Boolean
-            ' The same NameOf key is used for visibility settings, so renaming the property also
-            ' detaches any saved Hide or Show.
-            Select Case Me.UserCodeCheckVisibility(NameOf(Me.ProgressedFrom_Bursary1))
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-
-            End Select
-            Select Case Me.ViewMode
-                Case TortenixCoreEnums.ViewModeEnum.Search
-                    Return True
-                Case Else
-                    ' Outside Search the field is hidden when no Bursary1 Guid is present.
-                    If Not Me.ProgressedFrom_Bursary1.HasValue Then
-                        Return False
-                    Else
-                        Return True
-                    End If
-            End Select
-            Return uResult
-        End Get
-    End Property
-
-    ''' <summary>
-    ''' BURSARY2
-    ''' </summary>
-    <VSEditor("tblGroupMember", "Bursary2")>
-    Public ReadOnly Property ProgressedFrom_Bursary2 As Guid?
-        Get
-            ' The designer returns a fixed non-null Guid so the field is visible outside Search
-            ' mode.
-            If Bootstrapper.IsDesignMode = True Then
-                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Else
-                ' This gives Nothing when no membership is linked, which hides the field outside
-                ' Search.
-                Return Me.ProgressedFrom_GroupMemberLK?.Bursary2
-            End If
-        End Get
-    End Property
-
-    Public ReadOnly Property ProgressedFrom_Bursary2_Label As String
-        Get
-            Dim uResult As String = ""
-            If Not UserGetLabelDsc(NameOf(Me.ProgressedFrom_Bursary2), uResult) Then
-                uResult = XperiosLanguage.GetLanguageString("Bursary2", "Bursary 2")
-            End If
-            Return uResult
-        End Get
-    End Property
-
-    Public ReadOnly Property ProgressedFrom_Bursary2_Visible As Boolean
-        Get
-            Dim uResult As Boolean
-            ' Same rule order as ProgressedFrom_VATValue_Visible. An explicit user Hide or Show
-            ' wins, and Notspecified falls through.
-            Select Case Me.UserCodeCheckVisibility(NameOf(Me.ProgressedFrom_Bursary2))
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-
-            End Select
-            Select Case Me.ViewMode
-                Case TortenixCoreEnums.ViewModeEnum.Search
-                    Return True
-                Case Else
-                    ' Outside Search the field is hidden when no Bursary2 Guid is present.
-                    If Not Me.ProgressedFrom_Bursary2.HasValue Then
-                        Return False
-                    Else
-                        Return True
-                    End If
-            End Select
-            Return uResult
-        End Get
-    End Property
-
-    ''' <summary>
-    ''' BURSARY1 AMT
-    ''' </summary>
-    <VSEditor("tblGroupMember", "Bursary1Amt")>
-    Public ReadOnly Property ProgressedFrom_Bursary1Amt As Decimal
-        Get
-            If Bootstrapper.IsDesignMode = True Then
-                ' The designer value is 1 rather than 0, so ProgressedFrom_Bursary1Amt_Visible
-                ' does not hide the field and the formatted text has something to show.
-                Return 1
-            Else
-                ' If(..., 0D) turns a missing linked membership into 0. The _Visible check then
-                ' treats that as nothing to show, the same as a stored 0.
-                Return If(Me.ProgressedFrom_GroupMemberLK?.Bursary1Amt, 0D)
-            End If
-
-        End Get
-    End Property
-
-    Public ReadOnly Property ProgressedFrom_Bursary1Amt_Formatted As String
-        Get
-            Dim uResult As String = ""
-            ' When UserGetFormattedValue returns True, the default format below is skipped and
-            ' uResult is returned as that call left it. The NameOf key follows the property name,
-            ' as with labels.
-            If Not Me.UserGetFormattedValue(NameOf(Me.ProgressedFrom_Bursary1Amt), uResult) Then
-                ' The "c" specifier uses the current culture's currency format. For example, 12.5
-                ' under en-GB gives "£12.50".
-                uResult = String.Format("{0:c}", Me.ProgressedFrom_Bursary1Amt)
-            End If
-            Return uResult
-        End Get
-    End Property
-
-    Public ReadOnly Property ProgressedFrom_Bursary1Amt_Label As String
-        Get
-            Dim uResult As String = ""
-            If Not UserGetLabelDsc(NameOf(Me.ProgressedFrom_Bursary1Amt), uResult) Then
-                uResult = XperiosLanguage.GetLanguageString("Bursary1Amt", "Bursary 1 Amt")
-            End If
-            Return uResult
-        End Get
-    End Property
-
-    Public ReadOnly Property ProgressedFrom_Bursary1Amt_Visible As Boolean
-        Get
-            Dim uResult As Boolean
-            Select Case Me.UserCodeCheckVisibility(NameOf(Me.ProgressedFrom_Bursary1Amt))
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-
-            End Select
-            Select Case Me.ViewMode
-                Case TortenixCoreEnums.ViewModeEnum.Search
-                    Return True
-                Case Else
-                    If Me.ProgressedFrom_Bursary1Amt = 0 Then
-                        Return False
-                    Else
-                        Return True
-                    End If
-            End Select
-            Return uResult
-        End Get
-    End Property
-
-    ''' <summary>
-    ''' BURSARY2 AMT
-    ''' </summary>
-    <VSEditor("tblGroupMember", "Bursary2Amt")>
-    Public ReadOnly Property ProgressedFrom_Bursary2Amt As Decimal
-        Get
-            If Bootstrapper.IsDesignMode = True Then
-                Return 1
-            Else
-                ' A missing linked membership becomes 0, which hides the field outside Search.
-                Return If(Me.ProgressedFrom_GroupMemberLK?.Bursary2Amt, 0D)
-            End If
-
-        End Get
-    End Property
-
-    Public ReadOnly Property ProgressedFrom_Bursary2Amt_Formatted As String
-        Get
-            Dim uResult As String = ""
-            ' A user format takes precedence. Otherwise "c" gives the current culture's currency,
-            ' for example 12.5 gives "£12.50" under en-GB.
-            If Not Me.UserGetFormattedValue(NameOf(Me.ProgressedFrom_Bursary2Amt), uResult) Then
-                uResult = String.Format("{0:c}", Me.ProgressedFrom_Bursary2Amt)
-            End If
-            Return uResult
-        End Get
-    End Property
-
-    Public ReadOnly Property ProgressedFrom_Bursary2Amt_Label As String
-        Get
-            Dim uResult As String = ""
-            If Not UserGetLabelDsc(NameOf(Me.ProgressedFrom_Bursary2Amt), uResult) Then
-                uResult = XperiosLanguage.GetLanguageString("Bursary2Amt", "Bursary 2 Amt")
-            End If
-            Return uResult
-        End Get
-    End Property
-
-    Public ReadOnly Property ProgressedFrom_Bursary2Amt_Visible As Boolean
-        Get
-            Dim uResult As Boolean
-            Select Case Me.UserCodeCheckVisibility(NameOf(Me.ProgressedFrom_Bursary2Amt))
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-
-            End Select
-            Select Case Me.ViewMode
-                Case TortenixCoreEnums.ViewModeEnum.Search
-                    Return True
-                Case Else
-                    ' A stored 0 and a missing linked membership are indistinguishable here. Both
-                    ' hide the field outside Search.
-                    If Me.ProgressedFrom_Bursary2Amt = 0 Then
-                        Return False
-                    Else
-                        Return True
-                    End If
-            End Select
-            Return uResult
-        End Get
-    End Property
 
 
-    ''' <summary>
-    ''' Remission
-    ''' </summary>
-    <VSEditor("tblGroupMember", "Remission")>
-    Public ReadOnly Property ProgressedFrom_Remission As Guid?
-        Get
-            ' The designer returns a non-null Guid so HasValue is True and the field shows.
-            If Bootstrapper.IsDesignMode = True Then
-                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Else
-                ' This is Nothing when no membership is linked.
-                Return Me.ProgressedFrom_GroupMemberLK?.Remission
-            End If
 
-        End Get
-    End Property
 
-    Public ReadOnly Property ProgressedFrom_Remission_Label As String
-        Get
-            Dim uResult As String = ""
-            If Not UserGetLabelDsc(NameOf(Me.ProgressedFrom_Remission), uResult) Then
-                uResult = XperiosLanguage.GetLanguageString("Remission", "Remission")
-            End If
-            Return uResult
-        End Get
-    End Property
 
-    Public ReadOnly Property ProgressedFrom_Remission_Visible As Boolean
-        Get
-            Dim uResult As Boolean
-            Select Case Me.UserCodeCheckVisibility(NameOf(Me.ProgressedFrom_Remission))
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
-            End Select
-            Select Case Me.ViewMode
-                Case TortenixCoreEnums.ViewModeEnum.Search
-                    Return True
-                Case Else
-                    ' Outside Search the field is hidden when no Remission Guid is present.
-                    If Not Me.ProgressedFrom_Remission.HasValue Then
-                        Return False
-                    Else
-                        Return True
-                    End If
-            End Select
-            Return uResult
-        End Get
-    End Property
+
+
+
+
+
+
+
+
+
+
+
 
     ''' <summary>
     ''' Remission Amount 
@@ -525,125 +239,12 @@ Partial Public Class GroupMemberViewModel
         End Get
     End Property
 
-    ''' <summary>
-    ''' DiscDsc
-    ''' </summary>
-    <VSEditor("tblGroupMember", "DiscountDsc", MaxLength:=255)>
-    Public ReadOnly Property ProgressedFrom_DiscountDsc As String
-        Get
-            If Bootstrapper.IsDesignMode = True Then
-                ' The designer placeholder is non-empty so that the "" test in
-                ' ProgressedFrom_DiscountDsc_Visible shows the field.
-                Return "(DiscountDsc Value)"
-            Else
-                ' This returns Nothing, not "", when no membership is linked.
-                ' ProgressedFrom_DiscountDsc_Visible relies on VB string equality to treat both
-                ' the same.
-                Return Me.ProgressedFrom_GroupMemberLK?.DiscountDsc
-            End If
 
-        End Get
-    End Property
 
-    Public ReadOnly Property ProgressedFrom_DiscountDsc_Label As String
-        Get
-            Dim uResult As String = ""
-            If Not UserGetLabelDsc(NameOf(Me.ProgressedFrom_DiscountDsc), uResult) Then
-                uResult = XperiosLanguage.GetLanguageString("DiscountDsc", "Discount")
-            End If
-            Return uResult
-        End Get
-    End Property
 
-    Public ReadOnly Property ProgressedFrom_DiscountDsc_Visible As Boolean
-        Get
-            Dim uResult As Boolean
-            Select Case Me.UserCodeCheckVisibility(NameOf(Me.ProgressedFrom_DiscountDsc))
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
-            End Select
-            Select Case Me.ViewMode
-                Case TortenixCoreEnums.ViewModeEnum.Search
-                    Return True
-                Case Else
-                    ' VB string "=" treats Nothing as equal to "". A Nothing value, as returned
-                    ' when no membership is linked, hides the field just as an empty string does.
-                    If Me.ProgressedFrom_DiscountDsc = "" Then
-                        Return False
-                    Else
-                        Return True
-                    End If
-            End Select
-            Return uResult
-        End Get
-    End Property
 
-    ''' <summary>
-    ''' Discount
-    ''' </summary>
-    <VSEditor("tblGroupMember", "Discount")>
-    Public ReadOnly Property ProgressedFrom_Discount As Decimal
-        Get
-            If Bootstrapper.IsDesignMode = True Then
-                Return 1
-            Else
-                ' A missing linked membership becomes 0, which hides the field outside Search.
-                Return If(Me.ProgressedFrom_GroupMemberLK?.Discount, 0D)
-            End If
 
-        End Get
-    End Property
-
-    Public ReadOnly Property ProgressedFrom_Discount_Formatted As String
-        Get
-            Dim uResult As String = ""
-            ' A user format takes precedence over the currency default.
-            If Not Me.UserGetFormattedValue(NameOf(Me.ProgressedFrom_Discount), uResult) Then
-                uResult = String.Format("{0:c}", Me.ProgressedFrom_Discount)
-            End If
-            Return uResult
-        End Get
-    End Property
-
-    Public ReadOnly Property ProgressedFrom_Discount_Label As String
-        Get
-            Dim uResult As String = ""
-            If Not UserGetLabelDsc(NameOf(Me.ProgressedFrom_Discount), uResult) Then
-                uResult = XperiosLanguage.GetLanguageString("Discount", "Discount")
-            End If
-            Return uResult
-        End Get
-    End Property
-
-    Public ReadOnly Property ProgressedFrom_Discount_Visible As Boolean
-        Get
-            Dim uResult As Boolean
-            Select Case Me.UserCodeCheckVisibility(NameOf(Me.ProgressedFrom_Discount))
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-
-            End Select
-            Select Case Me.ViewMode
-                Case TortenixCoreEnums.ViewModeEnum.Search
-                    Return True
-                Case Else
-                    ' A stored 0 and a missing link both hide the discount outside Search.
-                    If Me.ProgressedFrom_Discount = 0 Then
-                        Return False
-                    Else
-                        Return True
-                    End If
-            End Select
-            Return uResult
-        End Get
-    End Property
 
     ''' <summary>
     ''' Multi Discount Type
@@ -1029,32 +630,7 @@ Partial Public Class GroupMemberViewModel
         End Get
     End Property
 
-    <VSEditor("tblGroupMember", "Narrative", MaxLength:=255)>
-    Public ReadOnly Property ProgressedFrom_Narrative As String
-        Get
-            If Bootstrapper.IsDesignMode = True Then
-                ' The designer returns non-empty placeholder text so bound controls have something
-                ' to display.
-                Return "(Narrative Value)"
-            Else
-                ' This returns Nothing when no membership is linked.
-                Return Me.ProgressedFrom_GroupMemberLK?.Narrative
-            End If
 
-        End Get
-    End Property
-
-    Public ReadOnly Property ProgressedFrom_Narrative_Label As String
-        Get
-            Dim uResult As String = ""
-            If Not UserGetLabelDsc(NameOf(Me.ProgressedFrom_Narrative), uResult) Then
-                ' This language string is used only when no user label is set for
-                ' ProgressedFrom_Narrative.
-                uResult = XperiosLanguage.GetLanguageString("Narrative", "Narrative")
-            End If
-            Return uResult
-        End Get
-    End Property
 
 
 #End Region

@@ -3,7 +3,6 @@ Imports Tortenix.Core.ViewModels
 Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class GroupMemberViewModel
-    Inherits PupilActivityViewModel
 
     ''' <summary>
     ''' Label rule used for every field: a user-defined label from UserGetLabelDsc wins. Otherwise

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class GroupMemberViewModel
-    Inherits PupilActivityViewModel
 
 #Region "Debtor_PostCode"
 

@@ -2,7 +2,6 @@ Imports Tortenix.Core
 Imports Tortenix.Core.ViewModels
 
 Partial Public Class GroupMemberViewModel 
-  Inherits Tortenix.Xperios.ViewModels.PupilActivityViewModel    
 
 #Region "Fields: InviteAuditionApplicant.tblAuditionApplicant"
 

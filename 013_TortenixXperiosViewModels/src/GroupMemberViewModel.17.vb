@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public Class GroupMemberViewModel
-    Inherits PupilActivityViewModel
 
 
 #Region "Term1InvoiceLineID_ DiscountCodeAmt"

@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class GroupMemberViewModel
-    Inherits PupilActivityViewModel
 
     ''' <summary>
     ''' Each field has up to four parts: a value read from the lookup, and a label, visibility rule

@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class GroupMemberViewModel
-    Inherits Tortenix.Xperios.ViewModels.PupilActivityViewModel
 
     ''' <summary>
     ''' Every invoice-line field in this partial class follows one pattern. It has a value read

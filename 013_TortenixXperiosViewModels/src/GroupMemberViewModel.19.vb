@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class GroupMemberViewModel
-    Inherits PupilActivityViewModel
 
 
 #Region "Term2InvoiceLineID_DLInvoiceLineLK"

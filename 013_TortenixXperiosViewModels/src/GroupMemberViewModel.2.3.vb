@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Shared.ViewModels
 Imports System.Threading
 
 Partial Public Class GroupMemberViewModel
-    Inherits PupilActivityViewModel
 
 #Region "Properties"
 

@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class GroupMemberViewModel
-    Inherits PupilActivityViewModel
 
 #Region " Term2InvoiceLineID "
 
@@ -446,16 +445,6 @@ Partial Public Class GroupMemberViewModel
 
 #Region "Term3InvoiceLineID"
 
-    ''' <summary>
-    ''' Passes the lookup property's name as a string, so renaming
-    ''' Term3InvoiceLineID_DLInvoiceLineLK without changing this text is not caught by the
-    ''' compiler. Await this before reading the Term3 fields below that are not nullable.
-    ''' </summary>
-    Public Async Function EnsureTerm3InvoiceLineID_DLInvoiceLineLKLoadedAsync() As Task
-
-        Await EnsureNavigationTargetAsync("Term3InvoiceLineID_DLInvoiceLineLK")
-
-    End Function
 
 #Region "Term3InvoiceLineID TransID"
     ''' <summary>

@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Core
 
 
 Partial Public Class GroupMemberViewModel
-    Inherits PupilActivityViewModel
 
     ''' <summary>
     ''' Visibility is decided in this order: the user-code result wins, then the view mode. Any

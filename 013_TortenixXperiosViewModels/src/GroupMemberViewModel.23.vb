@@ -7,7 +7,6 @@ Imports Tortenix.Xperios.Core.TortenixCoreEnums
 Imports Tortenix.Xperios.Models
 
 Partial Public Class GroupMemberViewModel
-    Inherits PupilActivityViewModel
 
 #Region "Source: tblDLInvoiceLine via LK Term4InvoiceLineID_DLInvoiceLineLK"
 

@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Models
 
 Partial Public Class GroupMemberViewModel
 
-    Inherits PupilActivityViewModel
 
 #Region "Invoice Line ID Items"
 

@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class GroupMemberViewModel
-    Inherits PupilActivityViewModel
 
 #Region " Term5InvoiceLineID Properties "
 
@@ -51,17 +50,6 @@ Partial Public Class GroupMemberViewModel
 #End Region
 
 
-    ''' <summary>
-    ''' Function to prepare underlying viewmodels,
-    ''' So to prevent refresh on a property call.
-    ''' </summary>
-    Public Async Function EnsureTerm6InvoiceLineID_DLInvoiceLineLKLoadedAsync() As Task
-        ' Await this before binding the Term6InvoiceLineID_* properties, so their getters find the
-        ' tblDLInvoiceLine row already loaded rather than loading it during a property read. The
-        ' load is keyed only by the current Term6InvoiceLineID value. The body holds no Await, so
-        ' the work finishes before the Task is returned.
-        Bootstrapper.EnsureLoadedOnceOfKeys("tblDLInvoiceLine", {CStr([Get]("Term6InvoiceLineID"))})
-    End Function
 #Region " Term6InvoiceLineID Properties "
 
     ''' <summary>

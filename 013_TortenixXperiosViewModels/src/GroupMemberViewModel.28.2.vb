@@ -3,7 +3,6 @@ Imports Tortenix.Core.ViewModels
 Imports Tortenix.Core
 Imports Tortenix.Xperios.Shared.ViewModels
 Partial Public Class GroupMemberViewModel
-    Inherits PupilActivityViewModel
 
 #Region "Begin membercode Term3InvoiceLineID_ActivityRate"
 
@@ -209,41 +208,6 @@ Partial Public Class GroupMemberViewModel
 
 #End Region
 #Region "Begin membercode Term4InvoiceLineID"
-    ''' <summary>
-    ''' Loads the Term4 invoice line lookup into the cache, but only when Term4InvoiceLineID is set
-    ''' and the cache is empty or holds a different line. When the ID is Nothing nothing happens,
-    ''' and a cache that already matches is kept without a fetch. On a failed fetch the cache is
-    ''' left as it was, so the next read of the lookup property tries again.
-    ''' </summary>
-    Public Async Function EnsureTerm4InvoiceLineID_DLInvoiceLineLKLoadedAsync() As Task
-        Dim pm_oOldModified As Boolean
-        If Term4InvoiceLineID IsNot Nothing Then
-            ' A cached line is reused only while its ID still equals Term4InvoiceLineID. Any
-            ' change of ID forces a new fetch.
-            If m_Term4InvoiceLineID_DLInvoiceLineLK Is Nothing OrElse m_Term4InvoiceLineID_DLInvoiceLineLK.ID <> Term4InvoiceLineID.Value Then
-                ' The Modified flag is saved before the fetch. For a detached member it is
-                ' restored at the end, so loading a lookup never leaves that flag changed. For an
-                ' attached member the flag is not restored.
-                pm_oOldModified = Modified
-                Dim lp_oLK As LKDLInvoiceLineViewModel = Await DLInvoiceLineLKDataProxy.GetLKDLInvoiceLineAsync(Term4InvoiceLineID)
-                If lp_oLK Is Nothing Then
-                    ' The error goes to the data error handler first. It is thrown only when the
-                    ' handler returns False, so a handled failure ends quietly with nothing
-                    ' cached.
-                    If Not Bootstrapper.DPWrapper.HandleDataError(New TortenixException("Your Request for Term4InvoiceLineID_DLInvoiceLineLK failed (the record was not found) - your session may have expired.", TortenixExceptionTypeEnum.ContextException)) Then
-                        Throw New TortenixException("Your Request for Term4InvoiceLineID_DLInvoiceLineLK failed (the record was not found) - your session may have expired.", TortenixExceptionTypeEnum.ContextException)
-                    End If
-                ElseIf EntityHasMatchingLookup(lp_oLK) Then
-                    m_Term4InvoiceLineID_DLInvoiceLineLK = lp_oLK
-                Else
-                    If Not Bootstrapper.DPWrapper.HandleDataError(New TortenixException("Your Request for Term4InvoiceLineID_DLInvoiceLineLK failed (the record retrieved by the request was not the same as the one requested) - your session may have expired.", TortenixExceptionTypeEnum.ContextException)) Then
-                        Throw New TortenixException("Your Request for Term4InvoiceLineID_DLInvoiceLineLK failed (the record retrieved by the request was not the same as the one requested) - your session may have expired.", TortenixExceptionTypeEnum.ContextException)
-                    End If
-                End If
-                If Not Attached Then Modified = pm_oOldModified
-            End If
-        End If
-    End Function
 
     ''' <summary>
     ''' Reading this never waits for data. When the ID is set but the cache is empty or stale, a
@@ -519,342 +483,58 @@ Partial Public Class GroupMemberViewModel
 #Region "Begin membercode Term4InvoiceLineID_Cost"
 
 
-    <VSEditor("tblDLInvoiceLine", "Cost")> Public ReadOnly Property Term4InvoiceLineID_Cost() As Decimal
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return CType("1", Decimal)
-            Else
-                Dim lp_oLK As LKDLInvoiceLineViewModel = Term4InvoiceLineID_DLInvoiceLineLK
-                If lp_oLK Is Nothing Then
-                    Return Nothing
-                Else
-                    Return lp_oLK.Cost
-                End If
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property Term4InvoiceLineID_Cost_Formatted() As String
-        Get
-            Dim lp_sDsc As String = ""
-            If UserGetFormattedValue("Term4InvoiceLineID_Cost", lp_sDsc) Then Return lp_sDsc
-            Return String.Format("{0:c}", Term4InvoiceLineID_Cost)
-        End Get
-    End Property
 
-    Public ReadOnly Property Term4InvoiceLineID_Cost_Label() As String
-        Get
-            Dim lp_sDsc As String = ""
-            If UserGetLabelDsc("Term4InvoiceLineID_Cost", lp_sDsc) Then Return lp_sDsc
-            Return XperiosLanguage.GetLanguageString("Cost", "Cost")
-        End Get
-    End Property
 
-    Public ReadOnly Property Term4InvoiceLineID_Cost_Visible() As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Term4InvoiceLineID_Cost")
-                Case CheckVisibilityEnum.DoesntExist
-                    Return False
-                Case CheckVisibilityEnum.MemberDefined
-                    Return True
-                Case CheckVisibilityEnum.NotDefined
-                    If Me.ViewMode = ViewModeEnum.EditMode Then
-                        If Term4InvoiceLineID_Cost = 0 Then
-                            Return False
-                        End If
-                    End If
-                    Return True
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
 
 #End Region
 #Region "Begin membercode Term4InvoiceLineID_Subsidy"
 
 
-    <VSEditor("tblDLInvoiceLine", "Subsidy")> Public ReadOnly Property Term4InvoiceLineID_Subsidy() As Guid?
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Else
-                Dim lp_oLK As LKDLInvoiceLineViewModel = Term4InvoiceLineID_DLInvoiceLineLK
-                If lp_oLK Is Nothing Then
-                    Return Nothing
-                Else
-                    Return lp_oLK.Subsidy
-                End If
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property Term4InvoiceLineID_Subsidy_Label() As String
-        Get
-            Dim lp_sDsc As String = ""
-            If UserGetLabelDsc("Term4InvoiceLineID_Subsidy", lp_sDsc) Then Return lp_sDsc
-            Return XperiosLanguage.GetLanguageString("Subsidy", "Subsidy")
-        End Get
-    End Property
 
-    Public ReadOnly Property Term4InvoiceLineID_Subsidy_Visible() As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Term4InvoiceLineID_Subsidy")
-                Case CheckVisibilityEnum.DoesntExist
-                    Return False
-                Case CheckVisibilityEnum.MemberDefined
-                    Return True
-                Case CheckVisibilityEnum.NotDefined
-                    If Me.ViewMode = ViewModeEnum.EditMode Then
-                        ' A line with no subsidy and a missing lookup both give Nothing, so either
-                        ' case hides the field in edit mode.
-                        If Term4InvoiceLineID_Subsidy Is Nothing Then
-                            Return False
-                        End If
-                    End If
-                    Return True
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
 
 #End Region
 #Region "Begin membercode Term4InvoiceLineID_SubsidyAmt"
 
 
-    <VSEditor("tblDLInvoiceLine", "SubsidyAmt")> Public ReadOnly Property Term4InvoiceLineID_SubsidyAmt() As Decimal
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return CType("1", Decimal)
-            Else
-                Dim lp_oLK As LKDLInvoiceLineViewModel = Term4InvoiceLineID_DLInvoiceLineLK
-                If lp_oLK Is Nothing Then
-                    Return Nothing
-                Else
-                    Return lp_oLK.SubsidyAmt
-                End If
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property Term4InvoiceLineID_SubsidyAmt_Formatted() As String
-        Get
-            Dim lp_sDsc As String = ""
-            If UserGetFormattedValue("Term4InvoiceLineID_SubsidyAmt", lp_sDsc) Then Return lp_sDsc
-            Return String.Format("{0:c}", Term4InvoiceLineID_SubsidyAmt)
-        End Get
-    End Property
 
-    Public ReadOnly Property Term4InvoiceLineID_SubsidyAmt_Label() As String
-        Get
-            Dim lp_sDsc As String = ""
-            If UserGetLabelDsc("Term4InvoiceLineID_SubsidyAmt", lp_sDsc) Then Return lp_sDsc
-            Return XperiosLanguage.GetLanguageString("SubsidyAmt", "Subsidy Amt")
-        End Get
-    End Property
 
-    Public ReadOnly Property Term4InvoiceLineID_SubsidyAmt_Visible() As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Term4InvoiceLineID_SubsidyAmt")
-                Case CheckVisibilityEnum.DoesntExist
-                    Return False
-                Case CheckVisibilityEnum.MemberDefined
-                    Return True
-                Case CheckVisibilityEnum.NotDefined
-                    If Me.ViewMode = ViewModeEnum.EditMode Then
-                        If Term4InvoiceLineID_SubsidyAmt = 0 Then
-                            Return False
-                        End If
-                    End If
-                    Return True
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
 
 #End Region
 #Region "Begin membercode Term4InvoiceLineID_SubsidyTransLineID"
 
 
-    <VSEditor("tblDLInvoiceLine", "SubsidyTransLineID")> Public ReadOnly Property Term4InvoiceLineID_SubsidyTransLineID() As Guid?
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Else
-                Dim lp_oLK As LKDLInvoiceLineViewModel = Term4InvoiceLineID_DLInvoiceLineLK
-                If lp_oLK Is Nothing Then
-                    Return Nothing
-                Else
-                    Return lp_oLK.SubsidyTransLineID
-                End If
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property Term4InvoiceLineID_SubsidyTransLineID_Label() As String
-        Get
-            Dim lp_sDsc As String = ""
-            If UserGetLabelDsc("Term4InvoiceLineID_SubsidyTransLineID", lp_sDsc) Then Return lp_sDsc
-            Return XperiosLanguage.GetLanguageString("SubsidyTransLineID", "Subsidy Trans Line ID")
-        End Get
-    End Property
 
-    Public ReadOnly Property Term4InvoiceLineID_SubsidyTransLineID_Visible() As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Term4InvoiceLineID_SubsidyTransLineID")
-                Case CheckVisibilityEnum.DoesntExist
-                    Return False
-                Case CheckVisibilityEnum.MemberDefined
-                    Return True
-                Case CheckVisibilityEnum.NotDefined
-                    If Me.ViewMode = ViewModeEnum.EditMode Then
-                        If Term4InvoiceLineID_SubsidyTransLineID Is Nothing Then
-                            Return False
-                        End If
-                    End If
-                    Return True
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
 
 #End Region
 #Region "Begin membercode Term4InvoiceLineID_Bursary1"
 
 
-    <VSEditor("tblDLInvoiceLine", "Bursary1")> Public ReadOnly Property Term4InvoiceLineID_Bursary1() As Guid?
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Else
-                Dim lp_oLK As LKDLInvoiceLineViewModel = Term4InvoiceLineID_DLInvoiceLineLK
-                If lp_oLK Is Nothing Then
-                    Return Nothing
-                Else
-                    Return lp_oLK.Bursary1
-                End If
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property Term4InvoiceLineID_Bursary1_Label() As String
-        Get
-            Dim lp_sDsc As String = ""
-            If UserGetLabelDsc("Term4InvoiceLineID_Bursary1", lp_sDsc) Then Return lp_sDsc
-            Return XperiosLanguage.GetLanguageString("Bursary1", "Bursary 1")
-        End Get
-    End Property
 
-    Public ReadOnly Property Term4InvoiceLineID_Bursary1_Visible() As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Term4InvoiceLineID_Bursary1")
-                Case CheckVisibilityEnum.DoesntExist
-                    Return False
-                Case CheckVisibilityEnum.MemberDefined
-                    Return True
-                Case CheckVisibilityEnum.NotDefined
-                    If Me.ViewMode = ViewModeEnum.EditMode Then
-                        If Term4InvoiceLineID_Bursary1 Is Nothing Then
-                            Return False
-                        End If
-                    End If
-                    Return True
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
 
 #End Region
 #Region "Begin membercode Term4InvoiceLineID_Bursary2"
 
 
-    <VSEditor("tblDLInvoiceLine", "Bursary2")> Public ReadOnly Property Term4InvoiceLineID_Bursary2() As Guid?
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Else
-                Dim lp_oLK As LKDLInvoiceLineViewModel = Term4InvoiceLineID_DLInvoiceLineLK
-                If lp_oLK Is Nothing Then
-                    Return Nothing
-                Else
-                    Return lp_oLK.Bursary2
-                End If
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property Term4InvoiceLineID_Bursary2_Label() As String
-        Get
-            Dim lp_sDsc As String = ""
-            If UserGetLabelDsc("Term4InvoiceLineID_Bursary2", lp_sDsc) Then Return lp_sDsc
-            Return XperiosLanguage.GetLanguageString("Bursary2", "Bursary 2")
-        End Get
-    End Property
 
-    Public ReadOnly Property Term4InvoiceLineID_Bursary2_Visible() As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Term4InvoiceLineID_Bursary2")
-                Case CheckVisibilityEnum.DoesntExist
-                    Return False
-                Case CheckVisibilityEnum.MemberDefined
-                    Return True
-                Case CheckVisibilityEnum.NotDefined
-                    If Me.ViewMode = ViewModeEnum.EditMode Then
-                        If Term4InvoiceLineID_Bursary2 Is Nothing Then
-                            Return False
-                        End If
-                    End If
-                    Return True
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
 
 #End Region
 #Region "Begin membercode Term4InvoiceLineID_Bursary1Amt"
 
 
-    <VSEditor("tblDLInvoiceLine", "Bursary1Amt")> Public ReadOnly Property Term4InvoiceLineID_Bursary1Amt() As Decimal
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return CType("1", Decimal)
-            Else
-                Dim lp_oLK As LKDLInvoiceLineViewModel = Term4InvoiceLineID_DLInvoiceLineLK
-                If lp_oLK Is Nothing Then
-                    Return Nothing
-                Else
-                    Return lp_oLK.Bursary1Amt
-                End If
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property Term4InvoiceLineID_Bursary1Amt_Formatted() As String
-        Get
-            Dim lp_sDsc As String = ""
-            If UserGetFormattedValue("Term4InvoiceLineID_Bursary1Amt", lp_sDsc) Then Return lp_sDsc
-            Return String.Format("{0:c}", Term4InvoiceLineID_Bursary1Amt)
-        End Get
-    End Property
 
-    Public ReadOnly Property Term4InvoiceLineID_Bursary1Amt_Label() As String
-        Get
-            Dim lp_sDsc As String = ""
-            If UserGetLabelDsc("Term4InvoiceLineID_Bursary1Amt", lp_sDsc) Then Return lp_sDsc
-            Return XperiosLanguage.GetLanguageString("Bursary1Amt", "Bursary 1Amt")
-        End Get
-    End Property
 
 
 #End Region

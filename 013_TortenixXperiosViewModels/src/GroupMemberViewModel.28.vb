@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 
 
 Partial Public Class GroupMemberViewModel
-    Inherits PupilActivityViewModel
 
 #Disable Warning BC42105 ' Function does not return a value on all code paths
 #Disable Warning BC42105 ' Function does not return a value on all code paths

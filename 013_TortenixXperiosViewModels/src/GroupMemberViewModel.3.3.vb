@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.Shared.DataProxy
 Imports System.ComponentModel
 
 Partial Public Class GroupMemberViewModel
-    Inherits PupilActivityViewModel
 
 #Region "Debtor Property"
 

@@ -3,47 +3,14 @@ Imports Tortenix.Core.ViewModels
 Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class GroupMemberViewModel
-    Inherits PupilActivityViewModel
 
 #Region "Term4InvoiceLineID_Reference (readonly)"
-    ''' <summary>
-    ''' Only the Inherit choice from UserCodeCheckVisibility depends on this record's own data.
-    ''' Inherit checks the view mode and the reference text, and any value not listed gives False.
-    ''' </summary>
-    Public ReadOnly Property Term4InvoiceLineID_Reference_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Term4InvoiceLineID_Reference")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Inherit
-                    ' Outside list mode the Inherit branch leaves the Select without returning and
-                    ' reaches the final Return True.
-                    If ViewMode = TortenixCoreEnums.ViewModeEnum.List Then
-                        ' In VB, string equality treats Nothing as equal to "", so a reference
-                        ' that is Nothing and one that is empty both give False here.
-                        If Term4InvoiceLineID_Reference = "" Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    End If
-                Case Else
-                    Return False
-            End Select
-            Return True
-        End Get
-    End Property
 #End Region
 
 #Region "Related LK Object - Term5InvoiceLineID"
 
 
 #Region "Async Accessor - Term5InvoiceLineID_DLInvoiceLineLK"
-    Public Async Function EnsureTerm5InvoiceLineID_DLInvoiceLineLKLoadedAsync() As Task
-
-    End Function
 #End Region
 
 #Region "Synchronous Accessor - Term5InvoiceLineID_DLInvoiceLineLK"
@@ -122,144 +89,13 @@ Partial Public Class GroupMemberViewModel
 #End Region
 
 #Region "TransID (readonly)"
-    <VSEditor("tblDLInvoiceLine", "TransID")>
-    Public ReadOnly Property Term5InvoiceLineID_TransID As Guid
-        Get
-            ' Design mode returns a fixed Guid without touching the lookup. Each field below
-            ' follows the same pattern with its own fixed sample value.
-            If Bootstrapper.IsDesignMode Then
-                Return (Guid.Parse("00000000-0000-0000-0000-000000000000"))
-            Else
-                Return Term5InvoiceLineID_DLInvoiceLineLK?.TransID
-            End If
-        End Get
-    End Property
-    Public ReadOnly Property Term5InvoiceLineID_TransID_Label As String
-        Get
-            ' UserGetLabelDsc fills strResponse and returns True when it supplies a label.
-            ' Otherwise the language lookup is asked for the "TransID" key, with "Trans ID" as the
-            ' default text.
-            Dim strResponse As String = ""
-
-            If (Not UserGetLabelDsc("Term5InvoiceLineID_TransID", strResponse)) Then
-                strResponse = XperiosLanguage.GetLanguageString("TransID", "Trans ID")
-            End If
-            Return strResponse
-        End Get
-    End Property
-    Public ReadOnly Property Term5InvoiceLineID_TransID_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Term5InvoiceLineID_TransID")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Inherit
-                    Select Case ViewMode
-                        Case TortenixCoreEnums.ViewModeEnum.List
-
-                    End Select
-                Case Else
-                    Return False
-            End Select
-            Return True
-        End Get
-    End Property
 #End Region
 
 
 #Region "TransLineNo (readonly)"
-    <VSEditor("tblDLInvoiceLine", "TransLineNo")>
-    Public ReadOnly Property Term5InvoiceLineID_TransLineNo As Integer
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return (1)
-            Else
-                Return Term5InvoiceLineID_DLInvoiceLineLK?.TransLineNo
-            End If
-        End Get
-    End Property
-    Public ReadOnly Property Term5InvoiceLineID_TransLineNo_Label As String
-        Get
-            Dim strResponse As String = ""
-
-            ' Same label pattern: a user label wins, and otherwise the "TransLineNo" language key
-            ' is used with "Trans Line No" as the default.
-            If (Not UserGetLabelDsc("Term5InvoiceLineID_TransLineNo", strResponse)) Then
-                strResponse = XperiosLanguage.GetLanguageString("TransLineNo", "Trans Line No")
-            End If
-            Return strResponse
-        End Get
-    End Property
-    Public ReadOnly Property Term5InvoiceLineID_TransLineNo_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Term5InvoiceLineID_TransLineNo")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return True
-                ' Under Inherit only list mode looks at the value. Every other view mode gives
-                ' True.
-                Case TortenixCoreEnums.CheckVisibilityEnum.Inherit
-                    If (ViewMode = TortenixCoreEnums.ViewModeEnum.List) Then
-                        ' A line number of 0 gives False in list view. Any other number gives
-                        ' True.
-                        If Term5InvoiceLineID_TransLineNo = 0 Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-            Return True
-        End Get
-    End Property
 #End Region
 
 #Region "VATCode (readonly)"
-    <VSEditor("tblDLInvoiceLine", "VATCode")>
-    Public ReadOnly Property Term5InvoiceLineID_VATCode As Guid
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return (Guid.Parse("00000000-0000-0000-0000-000000000000"))
-            Else
-                Return Term5InvoiceLineID_DLInvoiceLineLK?.VATCode
-            End If
-        End Get
-    End Property
-    Public ReadOnly Property Term5InvoiceLineID_VATCode_Label As String
-        Get
-            Dim strResponse As String = ""
-
-            ' The default text here is the key itself, "VATCode", with no space added.
-            If (Not UserGetLabelDsc("Term5InvoiceLineID_VATCode", strResponse)) Then
-                strResponse = XperiosLanguage.GetLanguageString("VATCode", "VATCode")
-            End If
-            Return strResponse
-        End Get
-    End Property
-    Public ReadOnly Property Term5InvoiceLineID_VATCode_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Term5InvoiceLineID_VATCode")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Inherit
-                    Select Case ViewMode
-                        Case TortenixCoreEnums.ViewModeEnum.List
-
-                    End Select
-                Case Else
-                    Return False
-            End Select
-            Return True
-        End Get
-    End Property
 #End Region
 
 
@@ -716,151 +552,14 @@ Partial Public Class GroupMemberViewModel
 
 
 #Region "Bursary2Amt (readonly)"
-    <VSEditor("tblDLInvoiceLine", "Bursary2Amt")>
-    Public ReadOnly Property Term5InvoiceLineID_Bursary2Amt As Decimal
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return (1)
-            Else
-                Return Term5InvoiceLineID_DLInvoiceLineLK?.Bursary2Amt
-            End If
-        End Get
-    End Property
-    Public ReadOnly Property Term5InvoiceLineID_Bursary2Amt_Formatted As String
-        Get
-            Dim strResponse As String = ""
-
-            If (Not UserGetFormattedValue("Term5InvoiceLineID_Bursary2Amt", strResponse)) Then
-                ' Same currency format as Cost, applied only when UserGetFormattedValue returns
-                ' False.
-                strResponse = String.Format("{0:c}", Term5InvoiceLineID_Bursary2Amt)
-            End If
-            Return ((strResponse))
-        End Get
-    End Property
-    Public ReadOnly Property Term5InvoiceLineID_Bursary2Amt_Label As String
-        Get
-            Dim strResponse As String = ""
-
-            If (Not UserGetLabelDsc("Term5InvoiceLineID_Bursary2Amt", strResponse)) Then
-                ' The default text is shown exactly as written, "Bursary 2Amt", unless a user
-                ' label or language entry replaces it.
-                strResponse = XperiosLanguage.GetLanguageString("Bursary2Amt", "Bursary 2Amt")
-            End If
-            Return strResponse
-        End Get
-    End Property
-    Public ReadOnly Property Term5InvoiceLineID_Bursary2Amt_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Term5InvoiceLineID_Bursary2Amt")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Inherit
-                    If (ViewMode = TortenixCoreEnums.ViewModeEnum.List) Then
-                        ' A second bursary amount of exactly 0 gives False in list view.
-                        If Term5InvoiceLineID_Bursary2Amt = 0 Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-            Return True
-        End Get
-    End Property
 #End Region
 
 
 #Region "Remission (readonly)"
-    <VSEditor("tblDLInvoiceLine", "Remission")>
-    Public ReadOnly Property Term5InvoiceLineID_Remission As Guid?
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return (Guid.Parse("00000000-0000-0000-0000-000000000000"))
-            Else
-                ' Nothing both when no line is cached and when the line has no remission.
-                Return Term5InvoiceLineID_DLInvoiceLineLK?.Remission
-            End If
-        End Get
-    End Property
-    Public ReadOnly Property Term5InvoiceLineID_Remission_Label As String
-        Get
-            Dim strResponse As String = ""
-
-            If (Not UserGetLabelDsc("Term5InvoiceLineID_Remission", strResponse)) Then
-                strResponse = XperiosLanguage.GetLanguageString("Remission", "Remission")
-            End If
-            Return strResponse
-        End Get
-    End Property
-    Public ReadOnly Property Term5InvoiceLineID_Remission_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Term5InvoiceLineID_Remission")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Inherit
-                    If (ViewMode = TortenixCoreEnums.ViewModeEnum.List) Then
-                        ' A missing remission gives False in list view. Other modes give True.
-                        If Term5InvoiceLineID_Remission Is Nothing Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-            Return True
-        End Get
-    End Property
 #End Region
 
 
 #Region "RemissionAmt (readonly)"
-    <VSEditor("tblDLInvoiceLine", "RemissionAmt")>
-    Public ReadOnly Property Term5InvoiceLineID_RemissionAmt As Decimal
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return (1)
-            Else
-                Return Term5InvoiceLineID_DLInvoiceLineLK?.RemissionAmt
-            End If
-        End Get
-    End Property
-    Public ReadOnly Property Term5InvoiceLineID_RemissionAmt_Formatted As String
-        Get
-            Dim strResponse As String = ""
-
-            If (Not UserGetFormattedValue("Term5InvoiceLineID_RemissionAmt", strResponse)) Then
-                ' Same currency format as Cost. For example 0 shows as "£0.00" under en-GB,
-                ' because formatting does not depend on any visibility rule.
-                strResponse = String.Format("{0:c}", Term5InvoiceLineID_RemissionAmt)
-            End If
-            Return ((strResponse))
-        End Get
-    End Property
-    Public ReadOnly Property Term5InvoiceLineID_RemissionAmt_Label As String
-        Get
-            Dim strResponse As String = ""
-
-            If (Not UserGetLabelDsc("Term5InvoiceLineID_RemissionAmt", strResponse)) Then
-                ' Same label pattern: a user label wins, and otherwise the "RemissionAmt" language
-                ' key is used with "Remission Amt" as the default.
-                strResponse = XperiosLanguage.GetLanguageString("RemissionAmt", "Remission Amt")
-            End If
-            Return strResponse
-        End Get
-    End Property
 #End Region
 
 End Class

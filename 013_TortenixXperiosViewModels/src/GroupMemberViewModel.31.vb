@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Client
 
 Partial Public Class GroupMemberViewModel
-    Inherits PupilActivityViewModel
 
 
 #Region "ProgressedFrom"

@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Client
 
 
 Partial Public Class GroupMemberViewModel
-    Inherits PupilActivityViewModel
 
 #Region "ProgressedFrom_Reason - Visible - Generated"
 

@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 Imports System.ComponentModel
 Partial Public Class GroupMemberViewModel
-    Inherits Tortenix.Xperios.ViewModels.PupilActivityViewModel
 
 ' tblGroupMember:ProgressedFrom ----
 ' tblServiceType:UseOfferProcess ----

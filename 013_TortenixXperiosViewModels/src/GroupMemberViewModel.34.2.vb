@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Shared.ViewModels
 Imports System.ComponentModel
 
 Partial Public Class GroupMemberViewModel
-    Inherits PupilActivityViewModel
 
 #Region " Emitted Properties "
 
@@ -14,27 +13,6 @@ Partial Public Class GroupMemberViewModel
 
 #Region " Visible "
 
-    '*------------------------------------------------------------------
-    '*  26/06/2022 07:22
-    '*  Visibility
-    '*------------------------------------------------------------------
-    Public ReadOnly Property Term6InvoiceLineID_SourceType_TuitionCharge_Visible As Boolean
-        Get
-            ' User code decides first: Ignored hides the field, Allowed shows it, and Processed
-            ' applies the default rule. For this source-type flag the default rule always shows
-            ' it.
-            Select Case UserCodeCheckVisibility("Term6InvoiceLineID_SourceType_TuitionCharge")
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityIgnored
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityAllowed
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityProcessed
-                    Return True
-            End Select
-            ' Reached for any result not listed above, which hides the field.
-            Return False
-        End Get
-    End Property
 
 #End Region
 
@@ -48,25 +26,6 @@ Partial Public Class GroupMemberViewModel
 
 #Region " Visible "
 
-    '*------------------------------------------------------------------
-    '*  26/06/2022 07:22
-    '*  Visibility
-    '*------------------------------------------------------------------
-    Public ReadOnly Property Term6InvoiceLineID_SourceType_Audition_Visible As Boolean
-        Get
-            ' Same rule as the tuition-charge flag: hidden only when user code returns Ignored or
-            ' an unlisted result.
-            Select Case UserCodeCheckVisibility("Term6InvoiceLineID_SourceType_Audition")
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityIgnored
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityAllowed
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityProcessed
-                    Return True
-            End Select
-            Return False
-        End Get
-    End Property
 
 #End Region
 
@@ -80,25 +39,6 @@ Partial Public Class GroupMemberViewModel
 
 #Region " Visible "
 
-    '*------------------------------------------------------------------
-    '*  26/06/2022 07:22
-    '*  Visibility
-    '*------------------------------------------------------------------
-    Public ReadOnly Property Term6InvoiceLineID_SourceType_EventCharge_Visible As Boolean
-        Get
-            ' Same rule as the tuition-charge flag: hidden only when user code returns Ignored or
-            ' an unlisted result.
-            Select Case UserCodeCheckVisibility("Term6InvoiceLineID_SourceType_EventCharge")
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityIgnored
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityAllowed
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityProcessed
-                    Return True
-            End Select
-            Return False
-        End Get
-    End Property
 
 #End Region
 
@@ -112,25 +52,6 @@ Partial Public Class GroupMemberViewModel
 
 #Region " Visible "
 
-    '*------------------------------------------------------------------
-    '*  26/06/2022 07:22
-    '*  Visibility
-    '*------------------------------------------------------------------
-    Public ReadOnly Property Term6InvoiceLineID_SourceType_StudyCharge_Visible As Boolean
-        Get
-            ' Same rule as the tuition-charge flag: hidden only when user code returns Ignored or
-            ' an unlisted result.
-            Select Case UserCodeCheckVisibility("Term6InvoiceLineID_SourceType_StudyCharge")
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityIgnored
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityAllowed
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityProcessed
-                    Return True
-            End Select
-            Return False
-        End Get
-    End Property
 
 #End Region
 
@@ -144,25 +65,6 @@ Partial Public Class GroupMemberViewModel
 
 #Region " Visible "
 
-    '*------------------------------------------------------------------
-    '*  26/06/2022 07:22
-    '*  Visibility
-    '*------------------------------------------------------------------
-    Public ReadOnly Property Term6InvoiceLineID_SourceType_ExamSessionCharge_Visible As Boolean
-        Get
-            ' Same rule as the tuition-charge flag: hidden only when user code returns Ignored or
-            ' an unlisted result.
-            Select Case UserCodeCheckVisibility("Term6InvoiceLineID_SourceType_ExamSessionCharge")
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityIgnored
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityAllowed
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityProcessed
-                    Return True
-            End Select
-            Return False
-        End Get
-    End Property
 
 #End Region
 
@@ -176,25 +78,6 @@ Partial Public Class GroupMemberViewModel
 
 #Region " Visible "
 
-    '*------------------------------------------------------------------
-    '*  26/06/2022 07:22
-    '*  Visibility
-    '*------------------------------------------------------------------
-    Public ReadOnly Property Term6InvoiceLineID_SourceType_GroupMembershipExtra_Visible As Boolean
-        Get
-            ' Same rule as the tuition-charge flag: hidden only when user code returns Ignored or
-            ' an unlisted result.
-            Select Case UserCodeCheckVisibility("Term6InvoiceLineID_SourceType_GroupMembershipExtra")
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityIgnored
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityAllowed
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityProcessed
-                    Return True
-            End Select
-            Return False
-        End Get
-    End Property
 
 #End Region
 
@@ -208,25 +91,6 @@ Partial Public Class GroupMemberViewModel
 
 #Region " Visible "
 
-    '*------------------------------------------------------------------
-    '*  26/06/2022 07:22
-    '*  Visibility
-    '*------------------------------------------------------------------
-    Public ReadOnly Property Term6InvoiceLineID_SourceType_EventExtra_Visible As Boolean
-        Get
-            ' Same rule as the tuition-charge flag: hidden only when user code returns Ignored or
-            ' an unlisted result.
-            Select Case UserCodeCheckVisibility("Term6InvoiceLineID_SourceType_EventExtra")
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityIgnored
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityAllowed
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityProcessed
-                    Return True
-            End Select
-            Return False
-        End Get
-    End Property
 
 #End Region
 
@@ -240,25 +104,6 @@ Partial Public Class GroupMemberViewModel
 
 #Region " Visible "
 
-    '*------------------------------------------------------------------
-    '*  26/06/2022 07:22
-    '*  Visibility
-    '*------------------------------------------------------------------
-    Public ReadOnly Property Term6InvoiceLineID_SourceType_ExamSessionAccompanist_Visible As Boolean
-        Get
-            ' Same rule as the tuition-charge flag: hidden only when user code returns Ignored or
-            ' an unlisted result.
-            Select Case UserCodeCheckVisibility("Term6InvoiceLineID_SourceType_ExamSessionAccompanist")
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityIgnored
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityAllowed
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityProcessed
-                    Return True
-            End Select
-            Return False
-        End Get
-    End Property
 
 #End Region
 
@@ -272,25 +117,6 @@ Partial Public Class GroupMemberViewModel
 
 #Region " Visible "
 
-    '*------------------------------------------------------------------
-    '*  26/06/2022 07:22
-    '*  Visibility
-    '*------------------------------------------------------------------
-    Public ReadOnly Property Term6InvoiceLineID_SourceType_DeliveryCharge_Visible As Boolean
-        Get
-            ' Same rule as the tuition-charge flag: hidden only when user code returns Ignored or
-            ' an unlisted result.
-            Select Case UserCodeCheckVisibility("Term6InvoiceLineID_SourceType_DeliveryCharge")
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityIgnored
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityAllowed
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityProcessed
-                    Return True
-            End Select
-            Return False
-        End Get
-    End Property
 
 #End Region
 
@@ -304,25 +130,6 @@ Partial Public Class GroupMemberViewModel
 
 #Region " Visible "
 
-    '*------------------------------------------------------------------
-    '*  26/06/2022 07:22
-    '*  Visibility
-    '*------------------------------------------------------------------
-    Public ReadOnly Property Term6InvoiceLineID_SourceType_GroupMembership_Visible As Boolean
-        Get
-            ' Same rule as the tuition-charge flag: hidden only when user code returns Ignored or
-            ' an unlisted result.
-            Select Case UserCodeCheckVisibility("Term6InvoiceLineID_SourceType_GroupMembership")
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityIgnored
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityAllowed
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityProcessed
-                    Return True
-            End Select
-            Return False
-        End Get
-    End Property
 
 #End Region
 
@@ -336,25 +143,6 @@ Partial Public Class GroupMemberViewModel
 
 #Region " Visible "
 
-    '*------------------------------------------------------------------
-    '*  26/06/2022 07:22
-    '*  Visibility
-    '*------------------------------------------------------------------
-    Public ReadOnly Property Term6InvoiceLineID_SourceType_HireCharge_Visible As Boolean
-        Get
-            ' Same rule as the tuition-charge flag: hidden only when user code returns Ignored or
-            ' an unlisted result.
-            Select Case UserCodeCheckVisibility("Term6InvoiceLineID_SourceType_HireCharge")
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityIgnored
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityAllowed
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityProcessed
-                    Return True
-            End Select
-            Return False
-        End Get
-    End Property
 
 #End Region
 
@@ -368,25 +156,6 @@ Partial Public Class GroupMemberViewModel
 
 #Region " Visible "
 
-    '*------------------------------------------------------------------
-    '*  26/06/2022 07:22
-    '*  Visibility
-    '*------------------------------------------------------------------
-    Public ReadOnly Property Term6InvoiceLineID_SourceType_SchoolContract_Visible As Boolean
-        Get
-            ' Same rule as the tuition-charge flag: hidden only when user code returns Ignored or
-            ' an unlisted result.
-            Select Case UserCodeCheckVisibility("Term6InvoiceLineID_SourceType_SchoolContract")
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityIgnored
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityAllowed
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityProcessed
-                    Return True
-            End Select
-            Return False
-        End Get
-    End Property
 
 #End Region
 
@@ -400,25 +169,6 @@ Partial Public Class GroupMemberViewModel
 
 #Region " Visible "
 
-    '*------------------------------------------------------------------
-    '*  26/06/2022 07:22
-    '*  Visibility
-    '*------------------------------------------------------------------
-    Public ReadOnly Property Term6InvoiceLineID_SourceType_TuitionSubsidy_Visible As Boolean
-        Get
-            ' Same rule as the tuition-charge flag: hidden only when user code returns Ignored or
-            ' an unlisted result.
-            Select Case UserCodeCheckVisibility("Term6InvoiceLineID_SourceType_TuitionSubsidy")
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityIgnored
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityAllowed
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityProcessed
-                    Return True
-            End Select
-            Return False
-        End Get
-    End Property
 
 #End Region
 
@@ -432,25 +182,6 @@ Partial Public Class GroupMemberViewModel
 
 #Region " Visible "
 
-    '*------------------------------------------------------------------
-    '*  26/06/2022 07:22
-    '*  Visibility
-    '*------------------------------------------------------------------
-    Public ReadOnly Property Term6InvoiceLineID_SourceType_HireSubsidy_Visible As Boolean
-        Get
-            ' Same rule as the tuition-charge flag: hidden only when user code returns Ignored or
-            ' an unlisted result.
-            Select Case UserCodeCheckVisibility("Term6InvoiceLineID_SourceType_HireSubsidy")
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityIgnored
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityAllowed
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityProcessed
-                    Return True
-            End Select
-            Return False
-        End Get
-    End Property
 
 #End Region
 
@@ -462,83 +193,16 @@ Partial Public Class GroupMemberViewModel
 
 #Region " Value "
 
-    ' @ModelProperty(MigrationSource, MigrationSource.Value)
-    <VSEditor("tblDLInvoiceLine", "SourceID")>
-    Public ReadOnly Property Term6InvoiceLineID_SourceID As Guid?
-        Get
-            ' Design mode returns a fixed placeholder without touching the invoice line lookup, so
-            ' the designer can render the field without data.
-            If Bootstrapper.IsDesignMode Then
-                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Else
-                ' The lookup is read once into a local, so the Nothing check and the member read
-                ' use the same object.
-                Dim oLK = Me.Term6InvoiceLineID_DLInvoiceLineLK
-                If oLK Is Nothing Then
-                    Return Nothing
-                Else
-                    Return oLK.SourceID
-                End If
-            End If
-
-        End Get
-
-    End Property
 
 #End Region
 
 #Region " Display "
 
-    Public ReadOnly Property Term6InvoiceLineID_SourceID_Label As String
-        Get
-            Dim sLabel As String = ""
-            ' UserGetLabelDsc fills sLabel and returns True when user settings supply a label. The
-            ' empty Then branch keeps that label, and only the Else falls back.
-            If UserGetLabelDsc("Term6InvoiceLineID_SourceID", sLabel) Then
-            Else
-                ' Falls back to the language string keyed "SourceID", with "Source ID" passed as
-                ' the default text.
-                sLabel = XperiosLanguage.GetLanguageString("SourceID", "Source ID")
-            End If
-            Return sLabel
-
-        End Get
-    End Property
 
 #End Region
 
 #Region " Visibility "
 
-    '*------------------------------------------------------------------
-    '*  26/06/2022 07:22
-    '*  Visibility
-    '*------------------------------------------------------------------
-    Public ReadOnly Property Term6InvoiceLineID_SourceID_Visible As Boolean
-        Get
-            ' Processed applies the default rule. In the Properties view an empty value is hidden,
-            ' and in every other view mode the field is shown.
-            Select Case UserCodeCheckVisibility("Term6InvoiceLineID_SourceID")
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityIgnored
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityAllowed
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityProcessed
-                    Select Case Me.ViewMode
-                        Case TortenixCoreEnums.ViewModeEnum.Properties
-                            ' Nothing here means either no linked invoice line or a line without a
-                            ' source.
-                            If Term6InvoiceLineID_SourceID Is Nothing Then
-                                Return False
-                            Else
-                                Return True
-                            End If
-                        Case Else
-                            Return True
-                    End Select
-            End Select
-            Return False
-        End Get
-    End Property
 
 #End Region
 
@@ -548,75 +212,16 @@ Partial Public Class GroupMemberViewModel
 
 #Region " Value "
 
-    ' @ModelProperty(MigrationSource, MigrationSource.Value)
-    <VSEditor("tblDLInvoiceLine", "ActivityRate")>
-    Public ReadOnly Property Term6InvoiceLineID_ActivityRate As Guid?
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Else
-                Dim oLK = Me.Term6InvoiceLineID_DLInvoiceLineLK
-                If oLK Is Nothing Then
-                    Return Nothing
-                Else
-                    Return oLK.ActivityRate
-                End If
-            End If
-
-        End Get
-
-    End Property
 
 #End Region
 
 #Region " Display "
 
-    Public ReadOnly Property Term6InvoiceLineID_ActivityRate_Label As String
-        Get
-            Dim sLabel As String = ""
-            If UserGetLabelDsc("Term6InvoiceLineID_ActivityRate", sLabel) Then
-            Else
-                sLabel = XperiosLanguage.GetLanguageString("ActivityRate", "Activity Rate")
-            End If
-            Return sLabel
-
-        End Get
-    End Property
 
 #End Region
 
 #Region " Visibility "
 
-    '*------------------------------------------------------------------
-    '*  26/06/2022 07:22
-    '*  Visibility
-    '*------------------------------------------------------------------
-    Public ReadOnly Property Term6InvoiceLineID_ActivityRate_Visible As Boolean
-        Get
-            ' Processed hides an empty activity rate in the Properties view only. Other view modes
-            ' always show it.
-            Select Case UserCodeCheckVisibility("Term6InvoiceLineID_ActivityRate")
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityIgnored
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityAllowed
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityProcessed
-                    Select Case Me.ViewMode
-                        Case TortenixCoreEnums.ViewModeEnum.Properties
-                            ' Nothing here means either no linked invoice line or a line without
-                            ' an activity rate.
-                            If Term6InvoiceLineID_ActivityRate Is Nothing Then
-                                Return False
-                            Else
-                                Return True
-                            End If
-                        Case Else
-                            Return True
-                    End Select
-            End Select
-            Return False
-        End Get
-    End Property
 
 #End Region
 
@@ -626,75 +231,16 @@ Partial Public Class GroupMemberViewModel
 
 #Region " Value "
 
-    ' @ModelProperty(MigrationSource, MigrationSource.Value)
-    <VSEditor("tblDLInvoiceLine", "PupilID")>
-    Public ReadOnly Property Term6InvoiceLineID_PupilID As Guid?
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Else
-                Dim oLK = Me.Term6InvoiceLineID_DLInvoiceLineLK
-                If oLK Is Nothing Then
-                    Return Nothing
-                Else
-                    Return oLK.PupilID
-                End If
-            End If
-
-        End Get
-
-    End Property
 
 #End Region
 
 #Region " Display "
 
-    Public ReadOnly Property Term6InvoiceLineID_PupilID_Label As String
-        Get
-            Dim sLabel As String = ""
-            If UserGetLabelDsc("Term6InvoiceLineID_PupilID", sLabel) Then
-            Else
-                sLabel = XperiosLanguage.GetLanguageString("PupilID", "Pupil ID")
-            End If
-            Return sLabel
-
-        End Get
-    End Property
 
 #End Region
 
 #Region " Visibility "
 
-    '*------------------------------------------------------------------
-    '*  26/06/2022 07:22
-    '*  Visibility
-    '*------------------------------------------------------------------
-    Public ReadOnly Property Term6InvoiceLineID_PupilID_Visible As Boolean
-        Get
-            ' Processed hides an empty pupil in the Properties view only. Other view modes always
-            ' show it.
-            Select Case UserCodeCheckVisibility("Term6InvoiceLineID_PupilID")
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityIgnored
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityAllowed
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityProcessed
-                    Select Case Me.ViewMode
-                        Case TortenixCoreEnums.ViewModeEnum.Properties
-                            ' Nothing here means either no linked invoice line or a line without a
-                            ' pupil.
-                            If Term6InvoiceLineID_PupilID Is Nothing Then
-                                Return False
-                            Else
-                                Return True
-                            End If
-                        Case Else
-                            Return True
-                    End Select
-            End Select
-            Return False
-        End Get
-    End Property
 
 #End Region
 
@@ -804,74 +350,16 @@ Partial Public Class GroupMemberViewModel
 
 #Region " Value "
 
-    ' @ModelProperty(MigrationSource, MigrationSource.Value)
-    <VSEditor("tblDLInvoiceLine", "Reference", MaxLength:=100)>
-    Public ReadOnly Property Term6InvoiceLineID_Reference As String
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return "(Reference Value)"
-            Else
-                Dim oLK = Me.Term6InvoiceLineID_DLInvoiceLineLK
-                If oLK Is Nothing Then
-                    Return Nothing
-                Else
-                    Return oLK.Reference
-                End If
-            End If
-
-        End Get
-
-    End Property
 
 #End Region
 
 #Region " Display "
 
-    Public ReadOnly Property Term6InvoiceLineID_Reference_Label As String
-        Get
-            Dim sLabel As String = ""
-            If UserGetLabelDsc("Term6InvoiceLineID_Reference", sLabel) Then
-            Else
-                sLabel = XperiosLanguage.GetLanguageString("Reference", "Reference")
-            End If
-            Return sLabel
-
-        End Get
-    End Property
 
 #End Region
 
 #Region " Visibility "
 
-    '*------------------------------------------------------------------
-    '*  26/06/2022 07:22
-    '*  Visibility
-    '*------------------------------------------------------------------
-    Public ReadOnly Property Term6InvoiceLineID_Reference_Visible As Boolean
-        Get
-            ' Processed hides a blank or missing reference in the Properties view only.
-            Select Case UserCodeCheckVisibility("Term6InvoiceLineID_Reference")
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityIgnored
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityAllowed
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityProcessed
-                    Select Case Me.ViewMode
-                        Case TortenixCoreEnums.ViewModeEnum.Properties
-                            ' In VB a string comparison with "" is also True for Nothing. This
-                            ' hides both a missing invoice line and a blank reference.
-                            If Term6InvoiceLineID_Reference = "" Then
-                                Return False
-                            Else
-                                Return True
-                            End If
-                        Case Else
-                            Return True
-                    End Select
-            End Select
-            Return False
-        End Get
-    End Property
 
 #End Region
 
@@ -983,410 +471,71 @@ Partial Public Class GroupMemberViewModel
 
 #Region " Term GroupID_GroupDsc "
 
-    ' @ModelProperty(MigrationSource, MigrationSource.Value)
-    <VSEditor("tblGroup", "GroupDsc", MaxLength:=100)>
-    Public ReadOnly Property GroupID_GroupDsc As String
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return "(GroupDsc Value)"
-            Else
-                Dim oLK = Me.GroupID_GroupLK
-                If oLK Is Nothing Then
-                    Return Nothing
-                Else
-                    Return oLK.GroupDsc
-                End If
-            End If
-
-        End Get
-
-    End Property
 
 #Region " Display "
 
-    Public ReadOnly Property GroupID_GroupDsc_Label As String
-        Get
-            Dim sLabel As String = ""
-            If UserGetLabelDsc("GroupID_GroupDsc", sLabel) Then
-            Else
-                sLabel = XperiosLanguage.GetLanguageString("GroupDsc", "Group")
-            End If
-            Return sLabel
-
-        End Get
-    End Property
 
 #End Region
 
 #Region " Visibility "
 
-    '*------------------------------------------------------------------
-    '*  26/06/2022 07:22
-    '*  Visibility
-    '*------------------------------------------------------------------
-    Public ReadOnly Property GroupID_GroupDsc_Visible As Boolean
-        Get
-            ' Processed hides a blank or missing group description in the Properties view only.
-            Select Case UserCodeCheckVisibility("GroupID_GroupDsc")
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityIgnored
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityAllowed
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityProcessed
-                    Select Case Me.ViewMode
-                        Case TortenixCoreEnums.ViewModeEnum.Properties
-                            ' As with the reference, = "" treats Nothing as empty, so the
-                            ' description is also hidden when no group is found.
-                            If GroupID_GroupDsc = "" Then
-                                Return False
-                            Else
-                                Return True
-                            End If
-                        Case Else
-                            Return True
-                    End Select
-            End Select
-            Return False
-        End Get
-    End Property
 
 #End Region
 
 #End Region
 
-    ' @ModelProperty(MigrationSource, MigrationSource.Value)
-    <VSEditor("tblGroup", "ServiceType")>
-    Public ReadOnly Property GroupID_ServiceType As Guid
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Else
-                Dim oLK = Me.GroupID_GroupLK
-                If oLK Is Nothing Then
-                    ' Guid is not nullable, so Nothing returns Guid's default value rather than a
-                    ' null. A missing group cannot be told apart from that value through this
-                    ' property.
-                    Return Nothing
-                Else
-                    Return oLK.ServiceType
-                End If
-            End If
-
-        End Get
-
-    End Property
 
 #Region " Display "
 
-    Public ReadOnly Property GroupID_ServiceType_Label As String
-        Get
-            Dim sLabel As String = ""
-            If UserGetLabelDsc("GroupID_ServiceType", sLabel) Then
-            Else
-                sLabel = XperiosLanguage.GetLanguageString("ServiceType", "Service Type")
-            End If
-            Return sLabel
-
-        End Get
-    End Property
 
 #End Region
 
 #Region " Visibility "
 
-    '*------------------------------------------------------------------
-    '*  26/06/2022 07:22
-    '*  Visibility
-    '*------------------------------------------------------------------
-    Public ReadOnly Property GroupID_ServiceType_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("GroupID_ServiceType")
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityIgnored
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityAllowed
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityProcessed
-                    Select Case Me.ViewMode
-                        Case TortenixCoreEnums.ViewModeEnum.Properties
-                            ' Both view modes show this field. Unlike the nullable fields, the
-                            ' Properties view has no empty check, so the field stays visible even
-                            ' when no group is found.
-                            Return True
-                        Case Else
-                            Return True
-                    End Select
-            End Select
-            Return False
-        End Get
-    End Property
 
 #End Region
 
-    ' @ModelProperty(MigrationSource, MigrationSource.Value)
-    <VSEditor("tblGroup", "CentreID")>
-    Public ReadOnly Property GroupID_CentreID As Guid
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Else
-                Dim oLK = Me.GroupID_GroupLK
-                If oLK Is Nothing Then
-                    ' As with ServiceType, a missing group yields Guid's default value, not
-                    ' Nothing.
-                    Return Nothing
-                Else
-                    Return oLK.CentreID
-                End If
-            End If
-
-        End Get
-
-    End Property
 
 #Region " Display "
 
-    Public ReadOnly Property GroupID_CentreID_Label As String
-        Get
-            Dim sLabel As String = ""
-            If UserGetLabelDsc("GroupID_CentreID", sLabel) Then
-            Else
-                sLabel = XperiosLanguage.GetLanguageString("CentreID", "Centre ID")
-            End If
-            Return sLabel
-
-        End Get
-    End Property
 
 #End Region
 
 #Region " Visibility "
 
-    '*------------------------------------------------------------------
-    '*  26/06/2022 07:22
-    '*  Visibility
-    '*------------------------------------------------------------------
-    Public ReadOnly Property GroupID_CentreID_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("GroupID_CentreID")
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityIgnored
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityAllowed
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityProcessed
-                    Select Case Me.ViewMode
-                        Case TortenixCoreEnums.ViewModeEnum.Properties
-                            ' Always shown once processed. A missing group still displays the
-                            ' non-nullable default here.
-                            Return True
-                        Case Else
-                            Return True
-                    End Select
-            End Select
-            Return False
-        End Get
-    End Property
 
 #End Region
 
-    ' @ModelProperty(MigrationSource, MigrationSource.Value)
-    <VSEditor("tblGroup", "Genre")>
-    Public ReadOnly Property GroupID_Genre As Guid?
-        Get
-            If Bootstrapper.IsDesignMode Then
-                ' The design-mode placeholder is non-null, so the Properties view keeps the field
-                ' visible in the designer.
-                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Else
-                Dim oLK = Me.GroupID_GroupLK
-                If oLK Is Nothing Then
-                    Return Nothing
-                Else
-                    Return oLK.Genre
-                End If
-            End If
-
-        End Get
-
-    End Property
 
 #Region " Display "
 
-    Public ReadOnly Property GroupID_Genre_Label As String
-        Get
-            Dim sLabel As String = ""
-            If UserGetLabelDsc("GroupID_Genre", sLabel) Then
-            Else
-                sLabel = XperiosLanguage.GetLanguageString("Genre", "Genre")
-            End If
-            Return sLabel
-
-        End Get
-    End Property
 
 #End Region
 
 #Region " Visibility "
 
-    '*------------------------------------------------------------------
-    '*  26/06/2022 07:22
-    '*  Visibility
-    '*------------------------------------------------------------------
-    Public ReadOnly Property GroupID_Genre_Visible As Boolean
-        Get
-            ' Processed hides a missing genre in the Properties view only.
-            Select Case UserCodeCheckVisibility("GroupID_Genre")
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityIgnored
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityAllowed
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityProcessed
-                    Select Case Me.ViewMode
-                        Case TortenixCoreEnums.ViewModeEnum.Properties
-                            ' Genre is nullable, so the Properties view hides it both when no
-                            ' group is found and when the group has no genre.
-                            If GroupID_Genre Is Nothing Then
-                                Return False
-                            Else
-                                Return True
-                            End If
-                        Case Else
-                            Return True
-                    End Select
-            End Select
-            Return False
-        End Get
-    End Property
 
 #End Region
 
-    ' @ModelProperty(MigrationSource, MigrationSource.Value)
-    <VSEditor("tblGroup", "UsePart")>
-    Public ReadOnly Property GroupID_UsePart As Boolean
-        Get
-            If Bootstrapper.IsDesignMode Then
-                ' Boolean cannot hold Nothing, so design mode and a missing group both give False.
-                ' Neither can be told apart from a group whose flag is False.
-                Return Nothing
-            Else
-                Dim oLK = Me.GroupID_GroupLK
-                If oLK Is Nothing Then
-                    Return Nothing
-                Else
-                    Return oLK.UsePart
-                End If
-            End If
-
-        End Get
-
-    End Property
 
 #Region " Display "
 
-    Public ReadOnly Property GroupID_UsePart_Label As String
-        Get
-            Dim sLabel As String = ""
-            If UserGetLabelDsc("GroupID_UsePart", sLabel) Then
-            Else
-                sLabel = XperiosLanguage.GetLanguageString("UsePart", "Use Part")
-            End If
-            Return sLabel
-
-        End Get
-    End Property
 
 #End Region
 
 #Region " Visibility "
 
-    '*------------------------------------------------------------------
-    '*  26/06/2022 07:22
-    '*  Visibility
-    '*------------------------------------------------------------------
-    Public ReadOnly Property GroupID_UsePart_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("GroupID_UsePart")
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityIgnored
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityAllowed
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityProcessed
-                    Select Case Me.ViewMode
-                        Case TortenixCoreEnums.ViewModeEnum.Properties
-                            ' Always shown once processed, even when the False comes from a
-                            ' missing group.
-                            Return True
-                        Case Else
-                            Return True
-                    End Select
-            End Select
-            Return False
-        End Get
-    End Property
 
 #End Region
 
-    ' @ModelProperty(MigrationSource, MigrationSource.Value)
-    <VSEditor("tblGroup", "UseMemberNo")>
-    Public ReadOnly Property GroupID_UseMemberNo As Boolean
-        Get
-            If Bootstrapper.IsDesignMode Then
-                ' As with UsePart, design mode and a missing group both read as False.
-                Return Nothing
-            Else
-                Dim oLK = Me.GroupID_GroupLK
-                If oLK Is Nothing Then
-                    Return Nothing
-                Else
-                    Return oLK.UseMemberNo
-                End If
-            End If
-
-        End Get
-
-    End Property
 
 #Region " Display "
 
-    Public ReadOnly Property GroupID_UseMemberNo_Label As String
-        Get
-            Dim sLabel As String = ""
-            If UserGetLabelDsc("GroupID_UseMemberNo", sLabel) Then
-            Else
-                sLabel = XperiosLanguage.GetLanguageString("UseMemberNo", "Use Member No")
-            End If
-            Return sLabel
-
-        End Get
-    End Property
 
 #End Region
 
 #Region " Visibility "
 
-    '*------------------------------------------------------------------
-    '*  26/06/2022 07:22
-    '*  Visibility
-    '*------------------------------------------------------------------
-    Public ReadOnly Property GroupID_UseMemberNo_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("GroupID_UseMemberNo")
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityIgnored
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityAllowed
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibilityProcessed
-                    Select Case Me.ViewMode
-                        Case TortenixCoreEnums.ViewModeEnum.Properties
-                            ' Always shown once processed, even when the False comes from a
-                            ' missing group.
-                            Return True
-                        Case Else
-                            Return True
-                    End Select
-            End Select
-            Return False
-        End Get
-    End Property
 
 #End Region
 

@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class GroupMemberViewModel
-    Inherits PupilActivityViewModel
 
 #Region " Custom Elements "
 
@@ -540,9 +539,6 @@ Partial Public Class GroupMemberViewModel
 
 #Region " Calculated Fields "
 
-    Public Async Function EnsurePupilID_PupilLKLoadedAsync() As Task
-
-    End Function
 
     ''' <summary>
     ''' The attribute binds this to PupilNo on tblPupil. Other pupil fields bind to tblContact

@@ -11,8 +11,7 @@ Imports Tortenix.Xperios.Models
 ''' string key passed to the customisation and language calls is a literal and must be kept in step
 ''' by hand when a detail is added or renamed.
 ''' </summary>
-Public Class GroupMemberViewModel
-    Inherits PupilActivityViewModel
+Public Partial Class GroupMemberViewModel
 
 #Region "From PupilViewModel"
 #Region "PupilID_MatureStudent"

@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public Class GroupMemberViewModel
-    Inherits PupilActivityViewModel
 
     ''' <summary>
     ''' Each field in this part comes as a group of properties: the value, a _Label, a _Visible and

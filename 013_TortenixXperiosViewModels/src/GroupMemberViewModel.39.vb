@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Core.Data
 ''' The ViewModel class for the tklv_GroupMember entity.
 ''' </summary>
 Partial Public Class GroupMemberViewModel
-    Inherits PupilActivityViewModel
    
 #Region " Calculated / Read Only Properties "  ' The Place that all the base property code lives.
 

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class GroupMemberViewModel
-    Inherits PupilActivityViewModel
 
     Public ReadOnly Property ServiceType_InvoiceFrequency_Visible As Boolean
         Get

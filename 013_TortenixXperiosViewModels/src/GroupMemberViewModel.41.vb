@@ -2,8 +2,7 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Client
 
-Public Class GroupMemberViewModel
-    Inherits PupilActivityViewModel
+Public Partial Class GroupMemberViewModel
 
 #Region "Private Fields"
 #End Region

@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Models
 
 Partial Public Class GroupMemberViewModel
 
-    Inherits PupilActivityViewModel
 
 #Region "Required Overrides"
     Public Overrides Async Function GetItemAsync(ID As Integer, IncludeDependantsMask As Integer) As Task(Of ServerReplyContext)
@@ -48,11 +47,6 @@ Partial Public Class GroupMemberViewModel
         Return dr.ToServerReplyContext
     End Function
 
-    Public Overrides Async Function BeforeUpdateUserCodeAsync() As Task(Of ServerReplyContext)
-
-        Return Await Task.FromResult(New ServerReplyContext)
-
-    End Function
 
     Public Overrides Async Function AfterUpdateUserCodeAsync() As Task(Of ServerReplyContext)
 
@@ -88,12 +82,6 @@ Partial Public Class GroupMemberViewModel
 
 #Region "Lookup Table Synchronisation"
 
-    Public Overrides Async Function LoadLookupsAsync() As Task(Of Boolean)
-        Await Me.LoadLookupTablesAsync()
-        ' This always reports success.
-        Me.LookupsLoaded = True
-        Return True
-    End Function
 
     Public Overrides Async Function SyncLookupsAsync() As Task(Of ServerReplyContext)
         ' Lookups are flagged as not loaded before the base sync runs, so it reloads them.

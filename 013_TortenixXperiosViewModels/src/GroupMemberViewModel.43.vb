@@ -9,8 +9,7 @@ Imports VelneNor.UmWeb.XupiterCore.Models
 ''' View model for one group membership; it adds loading of the membership this one was
 ''' transferred to.
 ''' </summary>
-Public Class GroupMemberViewModel
-    Inherits PupilActivityViewModel
+Public Partial Class GroupMemberViewModel
 
 #Region "Aggregate Property Rules"
 
@@ -31,10 +30,6 @@ Public Class GroupMemberViewModel
         Await MyBase.EnsureTerm6InvoiceLineID_DLInvoiceLineLKLoadedAsync
     End Function
 
-    Public Overrides Async Function EnsureProgressedFrom_GroupMemberLKLoadedAsync() As System.Threading.Tasks.Task
-        'just call the base version
-        Await MyBase.EnsureProgressedFrom_GroupMemberLKLoadedAsync
-    End Function
 
     Public Overrides Async Function EnsurePupilID_PupilLKLoadedAsync() As System.Threading.Tasks.Task
         'just call the base version
@@ -64,10 +59,6 @@ Public Class GroupMemberViewModel
         End If
     End Function
 
-    Public Overrides Async Function EnsureAuditionApplicant_AuditionApplicantLKLoadedAsync() As System.Threading.Tasks.Task
-        'just call the base version
-        Await MyBase.EnsureAuditionApplicant_AuditionApplicantLKLoadedAsync
-    End Function
 
 #End Region
 

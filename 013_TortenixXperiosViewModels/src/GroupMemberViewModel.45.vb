@@ -9,204 +9,10 @@ Imports Tortenix.Xperios.Shared.ViewModels
 
 
 Partial Public Class GroupMemberViewModel
-    Inherits PupilActivityViewModel
 
 #Region "Visibility"
 
 
-    ''' <summary>
-    ''' The category-group fields have no Browse check. With no override they are always shown.
-    ''' </summary>
-    Public ReadOnly Property Remission_ServiceTypeCategoryGroup_CentreTuition_Visible As Boolean
-        Get
-
-            Select Case UserCodeCheckVisibility("Remission_ServiceTypeCategoryGroup_CentreTuition")
-
-
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Default
-
-                    Return True
-
-                Case Else
-                    ' Any visibility value other than Hidden, Visible or Default hides the field.
-                    Return False
-            End Select
-
-
-        End Get
-    End Property
-    Public ReadOnly Property Remission_ServiceTypeCategoryGroup_Exams_Visible As Boolean
-        Get
-
-            Select Case UserCodeCheckVisibility("Remission_ServiceTypeCategoryGroup_Exams")
-
-
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Default
-
-                    Return True
-
-                Case Else
-                    Return False
-            End Select
-
-
-        End Get
-    End Property
-    Public ReadOnly Property Remission_ServiceTypeCategoryGroup_ResourceHire_Visible As Boolean
-        Get
-
-            Select Case UserCodeCheckVisibility("Remission_ServiceTypeCategoryGroup_ResourceHire")
-
-
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Default
-
-                    Return True
-
-                Case Else
-                    Return False
-            End Select
-
-
-        End Get
-    End Property
-    Public ReadOnly Property Remission_ServiceTypeCategoryGroup_SchoolTuition_Visible As Boolean
-        Get
-
-            Select Case UserCodeCheckVisibility("Remission_ServiceTypeCategoryGroup_SchoolTuition")
-
-
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Default
-
-                    Return True
-
-                Case Else
-                    Return False
-            End Select
-
-
-        End Get
-    End Property
-    Public ReadOnly Property Remission_ServiceTypeCategoryGroup_Studies_Visible As Boolean
-        Get
-
-            Select Case UserCodeCheckVisibility("Remission_ServiceTypeCategoryGroup_Studies")
-
-
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Default
-
-                    Return True
-
-                Case Else
-                    Return False
-            End Select
-
-
-        End Get
-    End Property
-    Public ReadOnly Property Remission_ServiceTypeCategoryGroup_Auditions_Visible As Boolean
-        Get
-
-            Select Case UserCodeCheckVisibility("Remission_ServiceTypeCategoryGroup_Auditions")
-
-
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Default
-
-                    Return True
-
-                Case Else
-                    Return False
-            End Select
-
-
-        End Get
-    End Property
-    Public ReadOnly Property Remission_ServiceTypeCategoryGroup_HomeTuition_Visible As Boolean
-        Get
-
-            Select Case UserCodeCheckVisibility("Remission_ServiceTypeCategoryGroup_HomeTuition")
-
-
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Default
-
-                    Return True
-
-                Case Else
-                    Return False
-            End Select
-
-
-        End Get
-    End Property
-    Public ReadOnly Property Remission_ServiceTypeCategoryGroup_Events_Visible As Boolean
-        Get
-
-            Select Case UserCodeCheckVisibility("Remission_ServiceTypeCategoryGroup_Events")
-
-
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Default
-
-                    Return True
-
-                Case Else
-                    Return False
-            End Select
-
-
-        End Get
-    End Property
-    Public ReadOnly Property Remission_ServiceTypeCategoryGroup_GroupMembership_Visible As Boolean
-        Get
-
-            Select Case UserCodeCheckVisibility("Remission_ServiceTypeCategoryGroup_GroupMembership")
-
-
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Default
-
-                    Return True
-
-                Case Else
-                    Return False
-            End Select
-
-
-        End Get
-    End Property
 
 
 #End Region
@@ -219,145 +25,19 @@ Partial Public Class GroupMemberViewModel
 #Region "LKViewModels Enumeration"
 
 
-    <VSEditor("tblRemission", "ServiceType")>
-    Public ReadOnly Property Remission_ServiceType As Guid?
-        Get
-            ' In design mode a fixed placeholder is returned, so the designer can show the field
-            ' without resolving any lookup.
-            If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Dim LK = Remission_RemissionLK
-            ' The result is Guid?, so a missing remission stays null.
-            ' Remission_ServiceType_Visible relies on that null.
-            If LK Is Nothing Then Return Nothing
-            Return LK.ServiceType
-        End Get
-    End Property
 
 
-    Public ReadOnly Property Remission_ServiceType_Label As String
-        Get
-            Dim repString As String = ""
-            ' A per-site label registered under the field's full name wins. Otherwise the caption
-            ' comes from the language table, using the English text when no translation exists.
-            If UserGetLabelDsc("Remission_ServiceType", repString) = False Then
-                repString = XperiosLanguage.GetLanguageString("ServiceType", "Service Type")
-            End If
-            Return repString
-        End Get
-    End Property
-
-    Public ReadOnly Property Remission_ServiceType_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Remission_ServiceType")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Default
-                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Browse Then
-                        ' In Browse mode an unset service type hides the field. In any other mode
-                        ' the field shows even when empty.
-                        If Remission_ServiceType Is Nothing Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
 
-    <VSEditor("tblRemission", "FromSchoolYear")>
-    Public ReadOnly Property Remission_FromSchoolYear As Byte
-        Get
-            If Bootstrapper.IsDesignMode Then Return 1
-            Dim LK = Remission_RemissionLK
-            ' Nothing converted to Byte is 0. So when no remission is found this reads as year 0,
-            ' which can't be told apart from a stored 0.
-            If LK Is Nothing Then Return Nothing
-            Return LK.FromSchoolYear
-        End Get
-    End Property
 
 
-    Public ReadOnly Property Remission_FromSchoolYear_Label As String
-        Get
-            Dim repString As String = ""
-            If UserGetLabelDsc("Remission_FromSchoolYear", repString) = False Then
-                repString = XperiosLanguage.GetLanguageString("FromSchoolYear", "From School Year")
-            End If
-            Return repString
-        End Get
-    End Property
-
-    Public ReadOnly Property Remission_FromSchoolYear_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Remission_FromSchoolYear")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Default
-                    ' Both branches return True because a Byte always holds a value. With no
-                    ' override this field is never hidden, and only a Hidden override removes it.
-                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Browse Then
-                        Return True
-                    Else
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
 
-    <VSEditor("tblRemission", "ToSchoolYear")>
-    Public ReadOnly Property Remission_ToSchoolYear As Byte
-        Get
-            If Bootstrapper.IsDesignMode Then Return 1
-            Dim LK = Remission_RemissionLK
-            ' As with FromSchoolYear, a missing remission gives 0 here rather than an empty value.
-            If LK Is Nothing Then Return Nothing
-            Return LK.ToSchoolYear
-        End Get
-    End Property
 
 
-    Public ReadOnly Property Remission_ToSchoolYear_Label As String
-        Get
-            Dim repString As String = ""
-            If UserGetLabelDsc("Remission_ToSchoolYear", repString) = False Then
-                repString = XperiosLanguage.GetLanguageString("ToSchoolYear", "To School Year")
-            End If
-            Return repString
-        End Get
-    End Property
 
-    Public ReadOnly Property Remission_ToSchoolYear_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Remission_ToSchoolYear")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Default
-                    ' Always shown unless overridden, as with FromSchoolYear.
-                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Browse Then
-                        Return True
-                    Else
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
+
+
 
 
     <VSEditor("tblRemission", "Archive")>
@@ -372,38 +52,7 @@ Partial Public Class GroupMemberViewModel
     End Property
 
 
-    Public ReadOnly Property Remission_Archive_Label As String
-        Get
-            Dim repString As String = ""
-            If UserGetLabelDsc("Remission_Archive", repString) = False Then
-                ' The language key "Archive" is shared with Subject_Archive_Label, so a
-                ' translation changes both captions. An override under "Remission_Archive" changes
-                ' only this one.
-                repString = XperiosLanguage.GetLanguageString("Archive", "Archive")
-            End If
-            Return repString
-        End Get
-    End Property
 
-    Public ReadOnly Property Remission_Archive_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Remission_Archive")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Default
-                    ' Both branches return True, so only a Hidden override hides the archive flag.
-                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Browse Then
-                        Return True
-                    Else
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
 #End Region
 
@@ -499,103 +148,14 @@ Partial Public Class GroupMemberViewModel
             Return LK.DisplayName
         End Get
     End Property
-    <VSEditor("tblSubject", "SubjectDsc", MaxLength:=30)>
-    Public ReadOnly Property Subject_SubjectDsc As String
-        Get
-            If Bootstrapper.IsDesignMode Then Return "(SubjectDsc Value)"
-            Dim LK = Subject_SubjectLK
-            If LK Is Nothing Then Return Nothing
-            Return LK.SubjectDsc
-        End Get
-    End Property
 
 
-    Public ReadOnly Property Subject_SubjectDsc_Label As String
-        Get
-            Dim repString As String = ""
-            If UserGetLabelDsc("Subject_SubjectDsc", repString) = False Then
-                ' The language key is "SubjectDsc", but the override key is the full field name
-                ' "Subject_SubjectDsc".
-                repString = XperiosLanguage.GetLanguageString("SubjectDsc", "Subject")
-            End If
-            Return repString
-        End Get
-    End Property
-
-    Public ReadOnly Property Subject_SubjectDsc_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Subject_SubjectDsc")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Default
-                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Browse Then
-                        ' The VB = operator treats a Nothing string as equal to "". So both an
-                        ' unresolved subject and a blank description hide this field when
-                        ' browsing.
-                        If Subject_SubjectDsc = "" Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
 
-    <VSEditor("tblSubject", "ResourceGroup")>
-    Public ReadOnly Property Subject_ResourceGroup As Guid?
-        Get
-            If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Dim LK = Subject_SubjectLK
-            ' Guid? keeps a missing subject as null, which Subject_ResourceGroup_Visible tests
-            ' for.
-            If LK Is Nothing Then Return Nothing
-            Return LK.ResourceGroup
-        End Get
-    End Property
 
 
-    Public ReadOnly Property Subject_ResourceGroup_Label As String
-        Get
-            Dim repString As String = ""
-            If UserGetLabelDsc("Subject_ResourceGroup", repString) = False Then
-                repString = XperiosLanguage.GetLanguageString("ResourceGroup", "Resource Group")
-            End If
-            Return repString
-        End Get
-    End Property
 
-    Public ReadOnly Property Subject_ResourceGroup_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Subject_ResourceGroup")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Default
-                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Browse Then
-                        ' In Browse mode a null resource group, whether unset or from an
-                        ' unresolved subject, hides the field.
-                        If Subject_ResourceGroup Is Nothing Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
+
 
 
     <VSEditor("tblSubject", "Archive")>
@@ -611,38 +171,7 @@ Partial Public Class GroupMemberViewModel
     End Property
 
 
-    Public ReadOnly Property Subject_Archive_Label As String
-        Get
-            Dim repString As String = ""
-            If UserGetLabelDsc("Subject_Archive", repString) = False Then
-                ' Shares the "Archive" language key with Remission_Archive_Label. Use the
-                ' "Subject_Archive" override to change this caption alone.
-                repString = XperiosLanguage.GetLanguageString("Archive", "Archive")
-            End If
-            Return repString
-        End Get
-    End Property
 
-    Public ReadOnly Property Subject_Archive_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Subject_Archive")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Default
-                    ' Both branches return True, so only a Hidden override hides the subject
-                    ' archive flag.
-                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Browse Then
-                        Return True
-                    Else
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
 #End Region
 
@@ -719,154 +248,20 @@ Partial Public Class GroupMemberViewModel
             Return LK.DisplayName
         End Get
     End Property
-    <VSEditor("tblSubsidy", "SubsidyDsc", MaxLength:=50)>
-    Public ReadOnly Property Subsidy_SubsidyDsc As String
-        Get
-            If Bootstrapper.IsDesignMode Then Return "(SubsidyDsc Value)"
-            Dim LK = Subsidy_SubsidyLK
-            If LK Is Nothing Then Return Nothing
-            Return LK.SubsidyDsc
-        End Get
-    End Property
 
 
-    Public ReadOnly Property Subsidy_SubsidyDsc_Label As String
-        Get
-            Dim repString As String = ""
-            If UserGetLabelDsc("Subsidy_SubsidyDsc", repString) = False Then
-                repString = XperiosLanguage.GetLanguageString("SubsidyDsc", "Subsidy")
-            End If
-            Return repString
-        End Get
-    End Property
-
-    Public ReadOnly Property Subsidy_SubsidyDsc_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Subsidy_SubsidyDsc")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Default
-                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Browse Then
-                        ' As with the subject description, a Nothing or blank subsidy description
-                        ' hides the field when browsing.
-                        If Subsidy_SubsidyDsc = "" Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
-
-    <VSEditor("tblSubsidy", "SubsidyFullDsc", MaxLength:=500)>
-    Public ReadOnly Property Subsidy_SubsidyFullDsc As String
-        Get
-            If Bootstrapper.IsDesignMode Then Return "(SubsidyFullDsc Value)"
-            Dim LK = Subsidy_SubsidyLK
-            If LK Is Nothing Then Return Nothing
-            Return LK.SubsidyFullDsc
-        End Get
-    End Property
 
 
-    Public ReadOnly Property Subsidy_SubsidyFullDsc_Label As String
-        Get
-            Dim repString As String = ""
-            If UserGetLabelDsc("Subsidy_SubsidyFullDsc", repString) = False Then
-                repString = XperiosLanguage.GetLanguageString("SubsidyFullDsc", "Subsidy Full")
-            End If
-            Return repString
-        End Get
-    End Property
-
-    Public ReadOnly Property Subsidy_SubsidyFullDsc_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Subsidy_SubsidyFullDsc")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Default
-                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Browse Then
-                        ' A Nothing or blank full description hides the field when browsing, and
-                        ' shows it in any other mode.
-                        If Subsidy_SubsidyFullDsc = "" Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
 
-    <VSEditor("tblSubsidy", "SchoolID")>
-    Public ReadOnly Property Subsidy_SchoolID As Guid
-        Get
-            If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Dim LK = Subsidy_SubsidyLK
-            ' Nothing converted to Guid gives Guid's default value, not a null. Callers can't test
-            ' this property for Nothing to detect a missing subsidy.
-            If LK Is Nothing Then Return Nothing
-            Return LK.SchoolID
-        End Get
-    End Property
 
 
-    Public ReadOnly Property Subsidy_SchoolID_Label As String
-        Get
-            Dim repString As String = ""
-            If UserGetLabelDsc("Subsidy_SchoolID", repString) = False Then
-                repString = XperiosLanguage.GetLanguageString("SchoolID", "School ID")
-            End If
-            Return repString
-        End Get
-    End Property
-
-    Public ReadOnly Property Subsidy_SchoolID_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Subsidy_SchoolID")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Default
-                    ' Both branches return True, so the school ID is shown whether or not a
-                    ' subsidy was found, unless an override hides it.
-                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Browse Then
-                        Return True
-                    Else
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
 
-    <VSEditor("tblSubsidy", "SubsidyType", MaxLength:=1)>
-    Public ReadOnly Property Subsidy_SubsidyType As String
-        Get
-            ' Design mode returns a one-character placeholder to fit MaxLength 1.
-            If Bootstrapper.IsDesignMode Then Return "P"
-            Dim LK = Subsidy_SubsidyLK
-            If LK Is Nothing Then Return Nothing
-            Return LK.SubsidyType
-        End Get
-    End Property
+
+
+
+
 
 
 #End Region

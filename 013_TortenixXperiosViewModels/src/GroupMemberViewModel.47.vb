@@ -8,7 +8,6 @@ Imports Tortenix.Xperios.Shared.ViewModels
 Imports Tortenix.Core.Extentions
 
 Partial Public Class GroupMemberViewModel
-    Inherits PupilActivityViewModel
 
     Public ReadOnly Property ShowGroupMemberHistory As Boolean
         Get
@@ -18,86 +17,14 @@ Partial Public Class GroupMemberViewModel
         End Get
     End Property
 
-    Public Overrides ReadOnly Property ServiceType_Visible As Boolean
-        Get
-            Return True
-        End Get
-    End Property
-
-    Public Overrides ReadOnly Property ServiceType_Label As String
-        Get
-            Return XperiosLanguage.GetLanguageString("ServiceType", "Service Type")
-        End Get
-    End Property
 
 
-    Public ReadOnly Property ServiceType_ServiceTypeDsc As String
-        Get
-            If Bootstrapper.IsDesignMode Then Return "(Service Type)"
-            ' The lookup view model, when present, takes precedence over the group lookup.
-            If Me.LKPupilActivityViewModel IsNot Nothing Then
-                Return Me.LKPupilActivityViewModel.GetValue(Of String)("ServiceTypeDsc")
-            Else
-                Dim LKGroupVM As LKGroupViewModel = Me.GroupID_GroupLK
-                Return LKGroupVM?.ServiceTypeDsc
-            End If
-        End Get
-    End Property
 
 
-    Public Property ShowAddDetail As Boolean
-        Get
-            Return Me.m_ShowAddDetail
-        End Get
-        Set(value As Boolean)
-            If Me.ChangePropertyValue(Of Boolean)(Me.m_ShowAddDetail, value) Then
-                Me.RaisePropertyChanged("ShowAddDetail")
-            End If
-        End Set
-    End Property
-    Public Property ProcessGroupMemberViewModel As ProcessGroupMemberViewModel
-        Get
-            Return Me.m_AddPupilToGroupMemberViewModel
-        End Get
-        Set(value As ProcessGroupMemberViewModel)
-            If Me.ChangePropertyValue(Of ProcessGroupMemberViewModel)(Me.m_AddPupilToGroupMemberViewModel, value) Then
-                Me.RaisePropertyChanged("ProcessGroupMemberViewModel")
-            End If
-        End Set
-    End Property
 
-    Public Overrides ReadOnly Property ProgressedTo As Guid?
-        Get
-            Return Me.LKGroupMemberViewModel?.ProgressedTo
-        End Get
-    End Property
 
-    Public Overrides Property ServiceType As Guid
-        Get
-            If Bootstrapper.IsDesignMode Then Return Guid.Empty
-            ' The lookup view model, when present, takes precedence over the value derived from
-            ' the group.
-            If Me.LKPupilActivityViewModel Is Nothing Then
-                Return Me.GroupID_ServiceType
-            Else
-                Return Me.LKPupilActivityViewModel.GetValue(Of Guid)("ServiceType")
-            End If
-        End Get
-        Set(value As Guid)
-            ' ServiceType cannot be assigned; any set throws.
-            Throw New Exception("Setting ServiceType Not Implemented")
-        End Set
-    End Property
 
-    Public Overrides ReadOnly Property ActivityDsc As String
-        Get
-            If Me.LKGroupMemberViewModel Is Nothing Then
-                Return Me.GroupID_GroupDsc
-            Else
-                Return Me.LKGroupMemberViewModel.GroupDsc
-            End If
-        End Get
-    End Property
+
     ''' <summary>
     ''' Statuses A, M, R and S take StartDate, C takes FinishDate, O takes OfferDate, and D, W, V
     ''' and any other status take ApplicationDateTime.
@@ -132,22 +59,7 @@ Partial Public Class GroupMemberViewModel
         End Get
     End Property
 
-    Public ReadOnly Property Name_Label As String
-        Get
-            Return XperiosLanguage.GetLanguageString("Name_Label", "Name")
-        End Get
-    End Property
-    Public ReadOnly Property Venue_Label As String
-        Get
-            Return XperiosLanguage.GetLanguageString("Venue", "Venue")
-        End Get
-    End Property
 
-    Public ReadOnly Property PupilDetailsHeader_Label As String
-        Get
-            Return XperiosLanguage.GetLanguageString("PupilDetails_Label", "Pupil Details")
-        End Get
-    End Property
     ''' <summary>
     ''' Status A with a FinishDate is orange, matching the "Withdrawn" tooltip. Unlisted statuses
     ''' fall back to green.
@@ -207,90 +119,11 @@ Partial Public Class GroupMemberViewModel
             End Select
         End Get
     End Property
-    Public Overrides Property LedgerCode As Guid?
-        Get
-            Return Me.LKGroupMemberViewModel.LedgerCode
-        End Get
-        Set(value As Guid?)
-        End Set
-    End Property
-    Public Overrides ReadOnly Property LedgerCode_Visible As Boolean
-        Get
-            Return True
-        End Get
-    End Property
-    Public Overrides ReadOnly Property LedgerCode_Label As String
-        Get
-            Return "Ledger Code"
-        End Get
-    End Property
 
-    Public ReadOnly Property LedgerCode_LedgerCodeDsc As String
-        Get
-            If Me.LKGroupMemberViewModel IsNot Nothing Then
-                Return Me.LKGroupMemberViewModel.LedgerCodeDsc
-            Else
-                Return ""
-            End If
-        End Get
-    End Property
 
-    ''' <summary>
-    ''' The ledger description is shown only when a ledger code is set.
-    ''' </summary>
-    Public ReadOnly Property LedgerCode_LedgerCodeDsc_Visible As Boolean
-        Get
-            If Me.LKGroupMemberViewModel IsNot Nothing Then
-                Return If(Me.LKGroupMemberViewModel.LedgerCode Is Nothing, False, True)
-            Else
-                Return False
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property LedgerCode_LedgerCodeRef As String
-        Get
-            If Me.LKGroupMemberViewModel IsNot Nothing Then
-                Return Me.LKGroupMemberViewModel.LedgerCodeRef
-            Else
-                Return ""
-            End If
-        End Get
-    End Property
 
-    ''' <summary>
-    ''' The ledger reference is shown only when a ledger code is set.
-    ''' </summary>
-    Public ReadOnly Property LedgerCode_LedgerCodeRef_Visible As Boolean
-        Get
-            If Me.LKGroupMemberViewModel IsNot Nothing Then
-                Return If(Me.LKGroupMemberViewModel.LedgerCode Is Nothing, False, True)
-            Else
-                Return False
-            End If
-        End Get
-    End Property
-    Public ReadOnly Property LedgerCode_LedgerCodeRef_Label As String
-        Get
-            Return "Ledger Code Ref"
-        End Get
-    End Property
 
-    Public ReadOnly Property Pupil_Header As String
-        Get
-            Return XperiosLanguage.GetLanguageString("PupilDetails_Label", "Pupil Details")
-        End Get
-    End Property
-    Public ReadOnly Property Membership_Header As String
-        Get
-            Return XperiosLanguage.GetLanguageString("Membership_Header", "Membership")
-        End Get
-    End Property
-    Public ReadOnly Property Billing_Header As String
-        Get
-            Return XperiosLanguage.GetLanguageString("Billing_Header", "Billing")
-        End Get
-    End Property
     Public ReadOnly Property Evidence_Header As String
         Get
             Return XperiosLanguage.GetLanguageString("Evidence_Label", "Evidence")
@@ -303,17 +136,6 @@ Partial Public Class GroupMemberViewModel
         End Get
     End Property
 
-    Public Overrides Function FilterLookup(Of T As BaseViewModel)(LKName As String, LKList As List(Of T)) As List(Of T)
-        Select Case LKName
-            Case "ActivityRate"
-                ' A missing ActivityRate list gives Nothing rather than an empty list.
-                Return If(LKList Is Nothing, Nothing, LKList.Where(Function(x) XperiosExtentions.XperiosExtentions.FilterActivityRates(CType(DirectCast(x, ILKActivityRateViewModel), ILKActivityRateViewModel))).ToList)
-            Case "Remission"
-                Return LKList.Where(Function(x) XperiosExtentions.XperiosExtentions.FilterRemission(CType(DirectCast(x, ILKRemissionViewModel), ILKRemissionViewModel))).ToList
-            Case Else
-                Return MyBase.FilterLookup(Of T)(LKName, LKList)
-        End Select
-    End Function
 
     ''' <summary>
     ''' Withdrawal is allowed only for an active member without a FinishDate, or for status R.
@@ -357,12 +179,6 @@ Partial Public Class GroupMemberViewModel
         Me.ParentUpdateableViewModel.RefreshToolBar(True)
     End Sub
 
-    Public Overrides Function UserGetLabelDsc(ByVal PropertyName As String, ByRef FormattedValue As String) As Boolean
-        Select Case PropertyName
-            Case Else
-                Return False
-        End Select
-    End Function
     ''' <summary>
     ''' TransferRequired takes precedence over every status. An active member with a FinishDate
     ''' later than today shows "Withdrawing", and one whose FinishDate is today or earlier shows
@@ -387,30 +203,6 @@ Partial Public Class GroupMemberViewModel
                 End If
             Case Else
                 Return False
-        End Select
-    End Function
-    Public Overrides Function UserCodeCheckVisibility(PropertyName As String) As TortenixCoreEnums.CheckVisibilityEnum
-        ' Fields are editable while adding, offering, editing detail or adding a pupil. Outside
-        ' these modes they are read-only.
-        Dim AddMode = (Me.DisplayMode = DisplayModeEnum.AddActivity OrElse Me.DisplayMode = DisplayModeEnum.OfferMode OrElse Me.ParentCollection.PupilActivityViewMode = PupilActivityViewModeEnum.EditDetail OrElse Me.ParentCollection.PupilActivityViewMode = PupilActivityViewModeEnum.AddPupil)
-
-        Select Case PropertyName
-            Case "Part"
-                ' Part is hidden when the group does not use parts, even in add mode.
-                If Me.GroupID_UsePart = False Then Return TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                Return If(AddMode, TortenixCoreEnums.CheckVisibilityEnum.All, TortenixCoreEnums.CheckVisibilityEnum.ReadOnly)
-            Case "Subject"
-                Return If(AddMode, TortenixCoreEnums.CheckVisibilityEnum.All, TortenixCoreEnums.CheckVisibilityEnum.ReadOnly)
-            Case "MemberNo"
-                ' MemberNo is hidden when the group does not use member numbers, even in add mode.
-                If Me.GroupID_UseMemberNo = False Then Return TortenixCoreEnums.CheckVisibilityEnum.Hidden
-
-                Return If(AddMode, TortenixCoreEnums.CheckVisibilityEnum.All, TortenixCoreEnums.CheckVisibilityEnum.ReadOnly)
-            Case "ShareContactInfo"
-                ' When the group requests contact sharing, the flag is read-only in every mode.
-                Return If(Me.GroupID_RequestShareContactInfo = True, TortenixCoreEnums.CheckVisibilityEnum.ReadOnly, If(AddMode, TortenixCoreEnums.CheckVisibilityEnum.All, TortenixCoreEnums.CheckVisibilityEnum.ReadOnly))
-            Case Else
-                Return MyBase.UserCodeCheckVisibility(PropertyName)
         End Select
     End Function
 
@@ -472,14 +264,6 @@ Partial Public Class GroupMemberViewModel
         DirectCast(Me.ProcessPupilActivityViewModel, IUpdateableViewModel)?.RefreshToolBar(True)
     End Sub
 
-    Public Overrides Async Function BeforeUpdateUserCodeAsync() As Task(Of ServerReplyContext)
-        Return Await MyBase.BeforeUpdateUserCodeAsync
-    End Function
-    Public Overrides Sub BeforeGetItem()
-        MyBase.BeforeGetItem()
-        ' This is set after the base call, so this mask is the one in effect.
-        Me.IncludeDependantsMask = 1
-    End Sub
     ''' <summary>
     ''' Statuses C and Z are left out of filtered lists.
     ''' </summary>
@@ -511,11 +295,4 @@ Partial Public Class GroupMemberViewModel
         Return SRC
     End Function
 
-    Public Async Function LoadLookupGroupEvidenceAsync() As Task(Of ServerReplyContext)
-        Dim SRC As New ServerReplyContext With {
-            .Success = True
-        }
-        Return SRC
-
-    End Function
 End Class

@@ -2,23 +2,7 @@ Imports Tortenix.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class GroupMemberViewModel
-    Inherits PupilActivityViewModel
 
-    ''' <summary>
-    ''' Protected Friend function.
-    ''' </summary>
-    Protected Friend Async Function SendAuditionInviteEmailAsync(ByVal AuditionDsc As String) As Task(Of ServerReplyContext)
-        Dim ret As ServerReplyContext = Nothing
-        ' The proxy constructor takes this flag, so it must be resolved before the proxy is
-        ' created.
-        Dim UseMaster As Boolean = Await GetUseMasterAsync()
-
-        Using CP As New Tortenix.Xperios.ClientServices.GroupMemberClientProxy(UseMaster, False)
-        End Using
-
-
-        Return ret
-    End Function
 #Region "Calculate"
 
     ''' <summary>

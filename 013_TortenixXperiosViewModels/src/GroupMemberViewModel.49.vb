@@ -9,7 +9,6 @@ Imports Tortenix.Xperios.ViewModels.TransferHelpers
 
 #End Region
 Partial Public Class GroupMemberViewModel
-  Inherits PupilActivityViewModel
 
   ''' <summary>
   ''' Fetches the debtor for Me.Debtor and caches it, unless the cached item already matches. The

@@ -11,7 +11,6 @@ Imports Tortenix.Xperios.Shared.ViewModels
 #Region " GroupMemberViewModel Class "
 
 Partial Public Class GroupMemberViewModel
-    Inherits PupilActivityViewModel
 
 #Region " Properties "
 

@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Shared.ViewModels
 Imports Tortenix.Xperios.Shared.DataProxy
 
 Partial Public Class GroupMemberViewModel
-	Inherits PupilActivityViewModel
 
 
 #Region "Confirm"
@@ -129,41 +128,6 @@ Partial Public Class GroupMemberViewModel
 		Return Await GetItemAsync(GroupMemberID, IncludeDependantsMask)
 	End Function
 
-	Friend Overridable Async Function GetItemAsync(ID As Guid, ByVal IncludeDependantsMask As Integer) As Task(Of ServerReplyContext)
-		Me.IncludeDependantsMask = IncludeDependantsMask
-
-		If Not Await UpdateRequiredAsync() Then
-			Return New ServerReplyContext
-		End If
-
-		If ParentCollection Is Nothing Then
-			LookupsLoaded = Await LoadLookupsAsync()
-		End If
-
-		BeforeGetItem()
-
-		Dim rc = Await New GroupMemberProxy(UseMaster, False).GetGroupMemberAsync(ID)
-
-		If rc.Success Then
-			' A successful call with no model is reported as not found.
-			If rc.Model Is Nothing Then
-				rc.ResultInformation = ""
-				rc.Success = False
-				rc.ErrorContext = New ErrorContext(String.Format("GroupMember with ID {0} not found", ID), "", "")
-				Return rc.ToServerReplyContext
-			End If
-
-			ItemModel = rc.Model
-
-			Await LoadLinkedTablesAsync()
-			Await AfterGetItemAsync()
-
-			' Cleared last so that loading linked data is not counted as an edit.
-			Modified = False
-		End If
-
-		Return rc.ToServerReplyContext
-	End Function
 
 
 #End Region

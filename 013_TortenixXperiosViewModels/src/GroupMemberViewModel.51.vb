@@ -5,48 +5,12 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.ClientServices
 
 Partial Public Class GroupMemberViewModel
-    Inherits PupilActivityViewModel
 
 #Region " Column Definitions "
 #End Region
 
 #Region "Update"
 
-    ''' <summary>
-    ''' Updates the item on the server
-    ''' </summary>
-    Protected Overrides Async Function UpdateAsync() As Task(Of ServerReplyContext)
-
-        ' A failing before-hook stops the update before any server call is made.
-        Dim updateReply As ServerReplyContext = Await Me.BeforeUpdateUserCodeAsync()
-        If Not (updateReply.Success) Then
-            Return updateReply
-        End If
-
-        Dim GroupMemberProxy As New GroupMemberProxy(Me.UseMaster, False)
-
-        updateReply = Await GroupMemberProxy.UpdateGroupMemberAsync(Me.ItemModel)
-        If Not (updateReply.Success) Then
-            Return updateReply
-        End If
-
-        ' The server has already saved the membership by this point, so a failing after-hook
-        ' returns its reply with the change stored but Modified still True.
-        updateReply = Await Me.AfterUpdateUserCodeAsync()
-        If Not (updateReply.Success) Then
-            Return updateReply
-        End If
-
-        ' Modified is cleared only after the before-hook, the server update and the after-hook
-        ' have all succeeded. Any earlier failure returns with the item still marked as changed.
-        Me.Modified = False
-        ' This reuses the proxy that performed the update. It runs after Modified is cleared, and
-        ' its outcome does not change the reply returned below.
-        Await Me.UpdateLKDataAsync(GroupMemberProxy)
-
-        Return updateReply
-
-    End Function
 
     Public Shared Async Function UpdateGroupMemberToSyncAsync(ByVal ClientServicesProxy As GroupMemberClientServices.GroupMemberClientServicesProxy, ByVal ItemViewModel As GroupMemberViewModel) As Task
 
@@ -150,20 +114,6 @@ Partial Public Class GroupMemberViewModel
 
 #Region "Look Up Data"
 
-    ''' <summary>
-    ''' Loads the lookup data
-    ''' </summary>
-    Protected Overrides Async Function LoadLookupsAsync() As Task(Of Boolean)
-
-        Await MyBase.LoadLookupsAsync
-
-        ' LookupsLoaded is set only after the base lookups have been awaited. True is returned
-        ' whatever the base call reported.
-        Me.LookupsLoaded = True
-
-        Return True
-
-    End Function
 #End Region
 
 #Region "Invoice Lines"

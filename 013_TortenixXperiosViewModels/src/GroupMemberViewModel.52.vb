@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Core
 
 Partial Class GroupMemberViewModel
-    Inherits PupilActivityViewModel
 
 
 #Region "FromTerm4InvoiceLineID"

@@ -7,7 +7,6 @@ Imports Tortenix.Xperios.Shared.ViewModels
 
 
 Partial Public Class GroupMemberViewModel
-    Inherits PupilActivityViewModel
 #Region " ~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~ CONSTRUCTORS ~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~ "
 
 

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class GroupMemberViewModel
-    Inherits PupilActivityViewModel
 
     Public Overrides ReadOnly Property TransferedFrom_ToolTip As String
         Get
@@ -161,12 +160,6 @@ Partial Public Class GroupMemberViewModel
 
 #Region "Item selected"
 
-    ''' <summary>
-    ''' Loading is delegated to the parent item, and its reply is passed through unchanged.
-    ''' </summary>
-    Public Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
-        Return Await EnsureParentItemLoadedAsync()
-    End Function
 
     Public Overrides Async Function GetItemAsync(Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
         ' Needs a loaded ItemModel whose DataProxy is a GroupMemberProxy. This overload reloads

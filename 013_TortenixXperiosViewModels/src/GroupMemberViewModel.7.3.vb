@@ -8,106 +8,12 @@ Imports Tortenix.Xperios.Shared.ViewModels
 #End Region ' Imports
 
 Partial Class GroupMemberViewModel
-  Inherits PupilActivityViewModel
 
 #Region " GroupMemberViewModel - Properties - Activity - ShareContactInfo "
 
-  <VSEditor("tblGroupMember", "ShareContactInfo")>
-  Public Property ShareContactInfo As Boolean
-    Get
-      ' In the designer a fixed placeholder is returned, so neither the data model nor the
-      ' lookup is touched.
-      If Bootstrapper.IsDesignMode Then
-        Return False
-      Else
-        ' The data model takes precedence; the lookup is read only when no data model is set.
-        If ItemModel IsNot Nothing Then
-          Return ItemModel.ShareContactInfo
-        Else
-          If LKGroupMemberViewModel IsNot Nothing Then
-            Return LKGroupMemberViewModel.GetValue(Of Boolean)("ShareContactInfo")
-          Else
-            ' Nothing on a Boolean is False, so with neither a data model nor a lookup the box
-            ' reads as unticked, not as unknown.
-            Return Nothing
-          End If
-        End If
-      End If
-    End Get
-    Set(value As Boolean)
-      ' Without a data model the assigned value is dropped silently, so an instance that only
-      ' reads from the lookup can't be edited through this property.
-      If ItemModel IsNot Nothing Then
 
-        '  Get the current value from the Data Model...
-        Dim oldValue = ItemModel.ShareContactInfo
 
-        '  Set the value against the Data Model...
-        If ChangePropertyValue(ItemModel.ShareContactInfo, value, "ShareContactInfo") Then RaisePropertyChanged(NameOf(ShareContactInfo))
 
-        ' Mark the underlying Model as modified
-        ItemModel.MarkAsModified()
-        '  Mark the ViewModel as Modified...
-        If Me.Attached Then ParentCollection.Modified = True
-        ' The parent collection is flagged only while this view model is attached to it; the
-        ' view model itself is always flagged.
-        Me.Modified = True
-
-        ' This runs even when ChangePropertyValue reports no change, as do the two modified
-        ' flags above it. Assigning the current value again therefore still marks the record and
-        ' its collection modified and calls PropertyModified with the unchanged old value.
-        PropertyModified(NameOf(ShareContactInfo), oldValue, True)
-
-      End If
-    End Set
-  End Property
-
-  Public Overloads ReadOnly Property ShareContactInfo_Label As String
-    Get
-      Dim tmpValue As String = ""
-
-      ' User code gets the first say on the label. When it supplies none, the language string
-      ' keyed by the field name is used, with the English text as its default.
-      If UserGetLabelDsc(NameOf(ShareContactInfo), tmpValue) = False Then
-        tmpValue = XperiosLanguage.GetLanguageString(NameOf(ShareContactInfo), "Share Contact Info")
-      End If
-
-      Return tmpValue
-    End Get
-  End Property
-
-  Public Overloads ReadOnly Property ShareContactInfo_Visible As Boolean
-    Get
-      ' Hide and any unrecognised result hide the field, and Unchecked always shows it. Checked
-      ' defers to ViewMode, and for this field both ViewMode branches show it.
-      Select Case UserCodeCheckVisibility(NameOf(ShareContactInfo))
-        Case TortenixCoreEnums.CheckVisibilityEnum.Hide
-          Return False
-        Case TortenixCoreEnums.CheckVisibilityEnum.Unchecked
-          Return True
-        Case TortenixCoreEnums.CheckVisibilityEnum.Checked
-          Select Case ViewMode
-            Case TortenixCoreEnums.ViewModeEnum.View
-              Return True
-            Case Else
-              Return True
-          End Select
-        Case Else
-          Return False
-      End Select
-    End Get
-  End Property
-
-  Public Overloads ReadOnly Property ShareContactInfo_ToolTip As String
-    Get
-      Dim tmpValue As String = UserDefinedToolTip(NameOf(ShareContactInfo))
-      ' An empty user tooltip stays empty; this field has no language-string fallback.
-      If tmpValue = "" Then
-        tmpValue = ""
-      End If
-      Return tmpValue
-    End Get
-  End Property
 
 #End Region ' GroupMemberViewModel - Properties - Activity - ShareContactInfo
 
@@ -445,65 +351,7 @@ Partial Class GroupMemberViewModel
     End Get
   End Property
 
-  Public Overrides Property StartDate As Date?
-    Get
-      If Bootstrapper.IsDesignMode Then
-        Return CDate("01-Jan-2000")
-      Else
-        If ItemModel IsNot Nothing Then
-          If ItemModel.StartDate.HasValue Then
-            Return ItemModel.StartDate
-          Else
-            Return Nothing
-          End If
-        Else
-          If LKGroupMemberViewModel IsNot Nothing Then
-            Return LKGroupMemberViewModel.GetValue(Of Date?)(NameOf(StartDate))
-          Else
-            Return Nothing
-          End If
-        End If
-      End If
-    End Get
-    Set(value As Date?)
-      If ItemModel IsNot Nothing Then
 
-        '  Get the current value from the Data Model...
-        Dim oldValue = ItemModel.StartDate
-
-        '  Set the value against the Data Model...
-        If ChangePropertyValue(ItemModel.StartDate, value, NameOf(StartDate)) Then
-          RaisePropertyChanged(NameOf(StartDate))
-          RaisePropertyChanged(NameOf(StartDate_Formatted))
-          ' StartDate_Visible depends on whether a date is set while in View mode. Without this
-          ' notification the field would keep its old visibility after the date is set or
-          ' cleared.
-          RaisePropertyChanged(NameOf(StartDate_Visible))
-        End If
-
-        ' Mark the underlying Model as modified
-        ItemModel.MarkAsModified()
-        '  Mark the ViewModel as Modified...
-        If Me.Attached Then ParentCollection.Modified = True
-        Me.Modified = True
-
-        PropertyModified(NameOf(StartDate), oldValue, True)
-
-      End If
-    End Set
-  End Property
-
-  Public Overrides ReadOnly Property StartDate_Label As String
-    Get
-      Dim tmpValue As String = ""
-
-      If UserGetLabelDsc(NameOf(StartDate), tmpValue) = False Then
-        tmpValue = XperiosLanguage.GetLanguageString(NameOf(StartDate), "Start Date")
-      End If
-
-      Return tmpValue
-    End Get
-  End Property
 
   ''' <summary>
   ''' Ticking sets the start date to today with the time part removed, even when a date was
@@ -556,15 +404,6 @@ Partial Class GroupMemberViewModel
     End Get
   End Property
 
-  Public Overrides ReadOnly Property StartDate_ToolTip As String
-    Get
-      Dim tmpValue As String = UserDefinedToolTip(NameOf(StartDate))
-      If tmpValue = "" Then
-        tmpValue = ""
-      End If
-      Return tmpValue
-    End Get
-  End Property
 
 #End Region ' GroupMemberViewModel - Properties - Activity - Start Date
 
@@ -601,62 +440,7 @@ Partial Class GroupMemberViewModel
     End Get
   End Property
 
-  Public Overrides Property Status As String
-    Get
-      If Bootstrapper.IsDesignMode Then
-        Return "A"
-      Else
-        If ItemModel IsNot Nothing Then
-          Return ItemModel.Status
-        Else
-          If LKGroupMemberViewModel IsNot Nothing Then
-            Return LKGroupMemberViewModel.GetValue(Of String)("Status")
-          Else
-            Return Nothing
-          End If
-        End If
-      End If
-    End Get
-    Set(value As String)
-      ' A null value is ignored, so this property can change the status but can never set it
-      ' back to null.
-      If value IsNot Nothing Then
-        If ItemModel IsNot Nothing Then
 
-          '  Get the current value from the Data Model...
-          Dim oldValue = ItemModel.Status
-
-          '  Set the value against the Data Model...
-          If ChangePropertyValue(ItemModel.Status, value, NameOf(Status)) Then
-            ' Status_Formatted is derived from the code, so it is refreshed alongside it.
-            RaisePropertyChanged(NameOf(Status))
-            RaisePropertyChanged(NameOf(Status_Formatted))
-          End If
-
-          ' Mark the underlying Model as modified
-          ItemModel.MarkAsModified()
-          '  Mark the ViewModel as Modified...
-          If Me.Attached Then ParentCollection.Modified = True
-          Me.Modified = True
-
-          PropertyModified(NameOf(Status), oldValue, True)
-
-        End If
-      End If
-    End Set
-  End Property
-
-  Public Overrides ReadOnly Property Status_Label As String
-    Get
-      Dim tmpValue As String = ""
-
-      If UserGetLabelDsc(NameOf(Status), tmpValue) = False Then
-        tmpValue = XperiosLanguage.GetLanguageString(NameOf(Status), "Status")
-      End If
-
-      Return tmpValue
-    End Get
-  End Property
 
   Public Overrides ReadOnly Property Status_Visible As Boolean
     Get
@@ -684,95 +468,13 @@ Partial Class GroupMemberViewModel
     End Get
   End Property
 
-  Public ReadOnly Property Status_Active_Visible As Boolean
-    Get
-      ' Each status option has its own user-code key, "Status_" followed by the member name.
-      ' Checked and Unchecked both show the option, and ViewMode plays no part.
-      Select Case UserCodeCheckVisibility("Status_Active")
-        Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-        Case TortenixCoreEnums.CheckVisibilityEnum.Unchecked : Return True
-        Case TortenixCoreEnums.CheckVisibilityEnum.Checked : Return True
-        Case Else : Return False
-      End Select
-    End Get
-  End Property
 
-  Public ReadOnly Property Status_Cancelled_Visible As Boolean
-    Get
-      Select Case UserCodeCheckVisibility("Status_Cancelled")
-        Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-        Case TortenixCoreEnums.CheckVisibilityEnum.Unchecked : Return True
-        Case TortenixCoreEnums.CheckVisibilityEnum.Checked : Return True
-        Case Else : Return False
-      End Select
-    End Get
-  End Property
 
-  Public ReadOnly Property Status_OfferDeclined_Visible As Boolean
-    Get
-      Select Case UserCodeCheckVisibility("Status_OfferDeclined")
-        Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-        Case TortenixCoreEnums.CheckVisibilityEnum.Unchecked : Return True
-        Case TortenixCoreEnums.CheckVisibilityEnum.Checked : Return True
-        Case Else : Return False
-      End Select
-    End Get
-  End Property
 
-  Public ReadOnly Property Status_Evaluating_Visible As Boolean
-    Get
-      Select Case UserCodeCheckVisibility("Status_Evaluating")
-        Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-        Case TortenixCoreEnums.CheckVisibilityEnum.Unchecked : Return True
-        Case TortenixCoreEnums.CheckVisibilityEnum.Checked : Return True
-        Case Else : Return False
-      End Select
-    End Get
-  End Property
 
-  Public ReadOnly Property Status_ModificationRequested_Visible As Boolean
-    Get
-      Select Case UserCodeCheckVisibility("Status_ModificationRequested")
-        Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-        Case TortenixCoreEnums.CheckVisibilityEnum.Unchecked : Return True
-        Case TortenixCoreEnums.CheckVisibilityEnum.Checked : Return True
-        Case Else : Return False
-      End Select
-    End Get
-  End Property
 
-  Public ReadOnly Property Status_Offered_Visible As Boolean
-    Get
-      Select Case UserCodeCheckVisibility("Status_Offered")
-        Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-        Case TortenixCoreEnums.CheckVisibilityEnum.Unchecked : Return True
-        Case TortenixCoreEnums.CheckVisibilityEnum.Checked : Return True
-        Case Else : Return False
-      End Select
-    End Get
-  End Property
 
-  Public ReadOnly Property Status_RequestedCancellation_Visible As Boolean
-    Get
-      Select Case UserCodeCheckVisibility("Status_RequestedCancellation")
-        Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-        Case TortenixCoreEnums.CheckVisibilityEnum.Unchecked : Return True
-        Case TortenixCoreEnums.CheckVisibilityEnum.Checked : Return True
-        Case Else : Return False
-      End Select
-    End Get
-  End Property
 
-  Public ReadOnly Property Status_SubmittedAudition_Visible As Boolean
-    Get
-      Select Case UserCodeCheckVisibility("Status_SubmittedAudition")
-        Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-        Case TortenixCoreEnums.CheckVisibilityEnum.Unchecked : Return True
-        Case TortenixCoreEnums.CheckVisibilityEnum.Checked : Return True
-        Case Else : Return False
-      End Select
-    End Get
-  End Property
 
   Public ReadOnly Property Status_ValidationRequired_Visible As Boolean
     Get

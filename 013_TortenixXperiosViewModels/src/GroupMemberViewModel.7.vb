@@ -18,7 +18,6 @@ Imports Tortenix.Xperios.Models
 #End Region
 
 Partial Public Class GroupMemberViewModel
-    Inherits PupilActivityViewModel
 
 #Region "ActivityRate_ActivityRateType"
 

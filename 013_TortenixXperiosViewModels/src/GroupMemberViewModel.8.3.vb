@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.Shared.ViewModels.XperiosLanguage
 Imports Tortenix.Xperios.Shared.ViewModels.XperiosMessageBox
 
 Partial Public Class GroupMemberViewModel
-    Inherits PupilActivityViewModel
 
     Public ReadOnly Property Status_Progressing_Visible As Boolean
         Get

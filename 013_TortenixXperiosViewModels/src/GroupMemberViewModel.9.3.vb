@@ -2,7 +2,6 @@ Imports Tortenix.Core.ViewModels
 Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class GroupMemberViewModel
-    Inherits PupilActivityViewModel
 
 #Region "View Only Modes"
   ''' <summary>
@@ -426,57 +425,7 @@ Partial Public Class GroupMemberViewModel
         End Get
     End Property
 
-    Public Overrides ReadOnly Property TransferedFrom_ToolTip() As String
-        Get
-            Dim res As String = UserDefinedToolTip("TransferedFrom")
-            If res = "" Then Return ""
-            Return res
-        End Get
-    End Property
 
-    Public Overrides Property VATCode As Guid?
-        Get
-            If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            If ItemModel IsNot Nothing Then
-                If ItemModel.VATCode IsNot Nothing Then
-                    Return ItemModel.VATCode
-                Else
-                    Return Nothing
-                End If
-            ElseIf LKGroupMemberViewModel IsNot Nothing Then
-                Return LKGroupMemberViewModel.GetValue(Of Guid?)("VATCode")
-            Else
-                Return Nothing
-            End If
-        End Get
-        Set(ByVal value As Guid?)
-            If ItemModel IsNot Nothing Then
-                Dim oldV As Guid? = ItemModel.VATCode
-                ' A changed VAT code also refreshes the dependent lookup property and the field's
-                ' visibility.
-                If ChangePropertyValue(ItemModel.VATCode, value, "VATCode") Then
-                    RaisePropertyChanged("VATCode")
-                    RaisePropertyChanged("VATCode_Visible")
-                    RaisePropertyChanged("VATCode_VATCodeLK")
-                End If
-                ItemModel.MarkAsModified()
-                If Me.Attached Then
-                    ParentCollection.Modified = True
-                End If
-                Me.Modified = True
-                PropertyModified("VATCode", oldV, True)
-            End If
-        End Set
-    End Property
-    Public Overrides ReadOnly Property VATCode_Label As String
-        Get
-            Dim _dsc As String = ""
-            ' The fallback text is the bare field name, unlike the spaced defaults used for the
-            ' term fields.
-            If UserGetLabelDsc("VATCode", _dsc) = False Then Return XperiosLanguage.GetLanguageString("VATCode", "VATCode")
-            Return _dsc
-        End Get
-    End Property
     Public Overrides Property VATCode_IsChecked As Boolean
         Get
             Return VATCode.HasValue
@@ -511,37 +460,7 @@ Partial Public Class GroupMemberViewModel
         End Set
     End Property
 
-    Public Overrides ReadOnly Property VATCode_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("VATCode")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Set_By_Forms_Runtime_Code
-                    Select Case ViewMode
-                        Case TortenixCoreEnums.ViewModeEnum.Simple
-                            If Not VATCode.HasValue Then
-                                Return False
-                            Else
-                                Return True
-                            End If
-                        Case Else
-                            Return True
-                    End Select
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
-    Public Overrides ReadOnly Property VATCode_ToolTip() As String
-        Get
-            Dim res As String = UserDefinedToolTip("VATCode")
-            If res = "" Then Return ""
-            Return res
-        End Get
-    End Property
 
     Public ReadOnly Property VATRate_Formatted As String
         Get
@@ -555,46 +474,6 @@ Partial Public Class GroupMemberViewModel
         End Get
     End Property
 
-    Public Overrides Property VATRate As Single
-        Get
-            ' Design mode returns 1 rather than 0 so the designer shows the rate even in Simple
-            ' mode.
-            If Bootstrapper.IsDesignMode Then Return 1
-            If ItemModel IsNot Nothing Then
-                Return ItemModel.VATRate
-            ElseIf LKGroupMemberViewModel IsNot Nothing Then
-                ' Read by field name, with the type given as Single. The lookup model's field name
-                ' and type must match.
-                Return LKGroupMemberViewModel.GetValue(Of Single)("VATRate")
-            Else
-                ' With no model at all, the rate is zero, which Simple mode treats as empty.
-                Return 0
-            End If
-        End Get
-        Set(ByVal value As Single)
-            If ItemModel IsNot Nothing Then
-                Dim oldV As Single = ItemModel.VATRate
-                If ChangePropertyValue(ItemModel.VATRate, value, "VATRate") Then
-                    RaisePropertyChanged("VATRate")
-                    ' The formatted text derives from VATRate, so it is refreshed alongside it.
-                    RaisePropertyChanged("VATRate_Formatted")
-                End If
-                ItemModel.MarkAsModified()
-                If Me.Attached Then
-                    ParentCollection.Modified = True
-                End If
-                Me.Modified = True
-                PropertyModified("VATRate", oldV, True)
-            End If
-        End Set
-    End Property
-    Public Overrides ReadOnly Property VATRate_Label As String
-        Get
-            Dim _dsc As String = ""
-            If UserGetLabelDsc("VATRate", _dsc) = False Then Return XperiosLanguage.GetLanguageString("VATRate", "VATRate")
-            Return _dsc
-        End Get
-    End Property
 
 
     Public Overrides ReadOnly Property VATRate_Visible As Boolean
@@ -624,13 +503,6 @@ Partial Public Class GroupMemberViewModel
         End Get
     End Property
 
-    Public Overrides ReadOnly Property VATRate_ToolTip() As String
-        Get
-            Dim res As String = UserDefinedToolTip("VATRate")
-            If res = "" Then Return ""
-            Return res
-        End Get
-    End Property
 
     Public ReadOnly Property VATValue_Formatted As String
         Get
@@ -644,44 +516,6 @@ Partial Public Class GroupMemberViewModel
         End Get
     End Property
 
-    Public Overrides Property VATValue As Decimal
-        Get
-            ' Design mode returns 1 so the amount is non-zero and stays visible in the designer.
-            If Bootstrapper.IsDesignMode Then Return 1
-            If ItemModel IsNot Nothing Then
-                Return ItemModel.VATValue
-            ElseIf LKGroupMemberViewModel IsNot Nothing Then
-                Return LKGroupMemberViewModel.GetValue(Of Decimal)("VATValue")
-            Else
-                ' Nothing for a Decimal is zero in Visual Basic, so with neither model present
-                ' this returns 0D, which VATValue_Visible treats as empty in Simple mode.
-                Return Nothing
-            End If
-        End Get
-        Set(ByVal value As Decimal)
-            If ItemModel IsNot Nothing Then
-                Dim oldV As Decimal = ItemModel.VATValue
-                If ChangePropertyValue(ItemModel.VATValue, value, "VATValue") Then
-                    RaisePropertyChanged("VATValue")
-                    ' The formatted text derives from VATValue, so it is refreshed alongside it.
-                    RaisePropertyChanged("VATValue_Formatted")
-                End If
-                ItemModel.MarkAsModified()
-                If Me.Attached Then
-                    ParentCollection.Modified = True
-                End If
-                Me.Modified = True
-                PropertyModified("VATValue", oldV, True)
-            End If
-        End Set
-    End Property
-    Public Overrides ReadOnly Property VATValue_Label As String
-        Get
-            Dim _dsc As String = ""
-            If UserGetLabelDsc("VATValue", _dsc) = False Then Return XperiosLanguage.GetLanguageString("VATValue", "VATValue")
-            Return _dsc
-        End Get
-    End Property
 
 
     Public Overrides ReadOnly Property VATValue_Visible As Boolean

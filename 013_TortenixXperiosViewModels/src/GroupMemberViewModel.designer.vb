@@ -2,7 +2,6 @@ Option Explicit On
 Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 Partial Public Class GroupMemberViewModel
-  Inherits PupilActivityViewModel
   'PROPERTIES----------------------------------------------------
 
 #Region "Property: Term3InvoiceLineID_SourceType - type:tINT"
@@ -336,96 +335,16 @@ Partial Public Class GroupMemberViewModel
     End Get
   End Property
 
-  Public ReadOnly Property Term3InvoiceLineID_ActivityRate_Visible As Boolean
-    Get
-      Select Case UserCodeCheckVisibility("Term3InvoiceLineID_ActivityRate")
-        Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-        Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-        Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-      Select Case ViewMode
-       Case TortenixCoreEnums.TModeEnum.xView
-        If Term3InvoiceLineID_ActivityRate Is Nothing Then Return False
-        Return True
-      End Select
-          Return True
-      End Select
-      Return False
-    End Get
-  End Property
 #End Region
 
 #Region "Property: tblDLInvoiceLine/PupilID"
-  <VSEditor("tblDLInvoiceLine", "PupilID")> _
-  Public ReadOnly Property Term3InvoiceLineID_PupilID As System.Nullable(Of System.Guid)
-    Get
-      If Bootstrapper.IsDesignMode Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
-      Dim o = Term3InvoiceLineID_DLInvoiceLineLK
-      If o Is Nothing Then Return Nothing
-      Return o.PupilID
-    End Get
-  End Property
 
-  Public ReadOnly Property Term3InvoiceLineID_PupilID_Label As String
-    Get
-      Dim result As String = ""
-      If UserGetLabelDsc("Term3InvoiceLineID_PupilID", result) Then Return result
-      Return XperiosLanguage.GetLanguageString("PupilID", "Pupil ID")
-    End Get
-  End Property
 
-  Public ReadOnly Property Term3InvoiceLineID_PupilID_Visible As Boolean
-    Get
-      Select Case UserCodeCheckVisibility("Term3InvoiceLineID_PupilID")
-        Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-        Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-        Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-      Select Case ViewMode
-       Case TortenixCoreEnums.TModeEnum.xView
-        If Term3InvoiceLineID_PupilID Is Nothing Then Return False
-        Return True
-      End Select
-          Return True
-      End Select
-      Return False
-    End Get
-  End Property
 #End Region
 
 #Region "Property: tblDLInvoiceLine/Reference - type:tSTRING"
-  <VSEditor("tblDLInvoiceLine", "Reference", MaxLength:=100)> _
-  Public ReadOnly Property Term3InvoiceLineID_Reference As String
-    Get
-      If Bootstrapper.IsDesignMode Then Return "(Reference Value)"
-      Dim o = Term3InvoiceLineID_DLInvoiceLineLK
-      If o Is Nothing Then Return Nothing
-      Return o.Reference
-    End Get
-  End Property
 
-  Public ReadOnly Property Term3InvoiceLineID_Reference_Label As String
-    Get
-      Dim result As String = ""
-      If UserGetLabelDsc("Term3InvoiceLineID_Reference", result) Then Return result
-      Return XperiosLanguage.GetLanguageString("Reference", "Reference")
-    End Get
-  End Property
 
-  Public ReadOnly Property Term3InvoiceLineID_Reference_Visible As Boolean
-    Get
-      Select Case UserCodeCheckVisibility("Term3InvoiceLineID_Reference")
-        Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-        Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-        Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-      Select Case ViewMode
-       Case TortenixCoreEnums.TModeEnum.xView
-        If Term3InvoiceLineID_Reference = "" Then Return False
-        Return True
-      End Select
-          Return True
-      End Select
-      Return False
-    End Get
-  End Property
 #End Region
 
 #Region "Property: tblDLInvoiceLine/CalculationDsc - type:tMEMO"
@@ -466,232 +385,25 @@ Partial Public Class GroupMemberViewModel
 #End Region
 
 
-  'LOADING FUNCTIONS
-  Public Async Function EnsureTerm4InvoiceLineID_DLInvoiceLineLKLoadedAsync() As System.Threading.Tasks.Task
-    If Term4InvoiceLineID_DLInvoiceLineLKLoader Is Nothing Then
-      Term4InvoiceLineID_DLInvoiceLineLKLoader = XperiosViewModelModule.CreateLoader(Of LKDLInvoiceLineViewModel)(Function(xsender) ToLKDLInvoiceLineViewModel(xsender))
-      Await Term4InvoiceLineID_DLInvoiceLineLKLoader(Term4InvoiceLineID, Me)
-    End If
-  End Function
 
-  <VSEditor("tblDLInvoiceLine", "TransID")> _
-  Public ReadOnly Property Term4InvoiceLineID_TransID As System.Guid
-    Get
-      If Bootstrapper.IsDesignMode Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
-      Dim o = Term4InvoiceLineID_DLInvoiceLineLK
-      If o Is Nothing Then Return Nothing
-      Return o.TransID
-    End Get
-  End Property
 
-  Public ReadOnly Property Term4InvoiceLineID_TransID_Label As String
-    Get
-      Dim result As String = ""
-      If UserGetLabelDsc("Term4InvoiceLineID_TransID", result) Then Return result
-      Return XperiosLanguage.GetLanguageString("TransID", "Trans ID")
-    End Get
-  End Property
 
-  Public ReadOnly Property Term4InvoiceLineID_TransID_Visible As Boolean
-    Get
-      Select Case UserCodeCheckVisibility("Term4InvoiceLineID_TransID")
-        Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-        Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-        Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-      Select Case ViewMode
-          End Select
-          Return True
-      End Select
-      Return False
-    End Get
-  End Property
 
-  <VSEditor("tblDLInvoiceLine", "TransLineNo")> _
-  Public ReadOnly Property Term4InvoiceLineID_TransLineNo As Integer
-    Get
-      If Bootstrapper.IsDesignMode Then Return 1
-      Dim o = Term4InvoiceLineID_DLInvoiceLineLK
-      If o Is Nothing Then Return Nothing
-      Return o.TransLineNo
-    End Get
-  End Property
 
-  Public ReadOnly Property Term4InvoiceLineID_TransLineNo_Label As String
-    Get
-      Dim result As String = ""
-      If UserGetLabelDsc("Term4InvoiceLineID_TransLineNo", result) Then Return result
-      Return XperiosLanguage.GetLanguageString("TransLineNo", "Trans Line No")
-    End Get
-  End Property
 
-  Public ReadOnly Property Term4InvoiceLineID_TransLineNo_Visible As Boolean
-    Get
-      Select Case UserCodeCheckVisibility("Term4InvoiceLineID_TransLineNo")
-        Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-        Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-        Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-      Select Case ViewMode
-       Case TortenixCoreEnums.TModeEnum.xView
-        If Term4InvoiceLineID_TransLineNo = Nothing Then Return False
-        Return True
-      End Select
-          Return True
-      End Select
-      Return False
-    End Get
-  End Property
 
-  <VSEditor("tblDLInvoiceLine", "VATCode")> _
-  Public ReadOnly Property Term4InvoiceLineID_VATCode As System.Guid
-    Get
-      If Bootstrapper.IsDesignMode Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
-      Dim o = Term4InvoiceLineID_DLInvoiceLineLK
-      If o Is Nothing Then Return Nothing
-      Return o.VATCode
-    End Get
-  End Property
 
-  Public ReadOnly Property Term4InvoiceLineID_VATCode_Label As String
-    Get
-      Dim result As String = ""
-      If UserGetLabelDsc("Term4InvoiceLineID_VATCode", result) Then Return result
-      Return XperiosLanguage.GetLanguageString("VATCode", "VATCode")
-    End Get
-  End Property
 
-  Public ReadOnly Property Term4InvoiceLineID_VATCode_Visible As Boolean
-    Get
-      Select Case UserCodeCheckVisibility("Term4InvoiceLineID_VATCode")
-        Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-        Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-        Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-      Select Case ViewMode
-          End Select
-          Return True
-      End Select
-      Return False
-    End Get
-  End Property
 
-  <VSEditor("tblDLInvoiceLine", "VATRate")> _
-  Public ReadOnly Property Term4InvoiceLineID_VATRate As Decimal
-    Get
-      If Bootstrapper.IsDesignMode Then Return 1
-      Dim o = Term4InvoiceLineID_DLInvoiceLineLK
-      If o Is Nothing Then Return Nothing
-      Return o.VATRate
-    End Get
-  End Property
 
-  Public ReadOnly Property Term4InvoiceLineID_VATRate_Formatted As String
-    Get
-      Dim result As String = ""
-      If UserGetFormattedValue("Term4InvoiceLineID_VATRate", result) Then Return result
-      Return String.Format("{0}", Term4InvoiceLineID_VATRate)
-    End Get
-  End Property
 
-  Public ReadOnly Property Term4InvoiceLineID_VATRate_Label As String
-    Get
-      Dim result As String = ""
-      If UserGetLabelDsc("Term4InvoiceLineID_VATRate", result) Then Return result
-      Return XperiosLanguage.GetLanguageString("VATRate", "VATRate")
-    End Get
-  End Property
 
-  Public ReadOnly Property Term4InvoiceLineID_VATRate_Visible As Boolean
-    Get
-      Select Case UserCodeCheckVisibility("Term4InvoiceLineID_VATRate")
-        Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-        Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-        Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-      Select Case ViewMode
-       Case TortenixCoreEnums.TModeEnum.xView
-        If Term4InvoiceLineID_VATRate = Nothing Then Return False
-        Return True
-      End Select
-          Return True
-      End Select
-      Return False
-    End Get
-  End Property
 
-  <VSEditor("tblDLInvoiceLine", "Cost")> _
-  Public ReadOnly Property Term4InvoiceLineID_Cost As Decimal
-    Get
-      If Bootstrapper.IsDesignMode Then Return 1
-      Dim o = Term4InvoiceLineID_DLInvoiceLineLK
-      If o Is Nothing Then Return Nothing
-      Return o.Cost
-    End Get
-  End Property
 
-  Public ReadOnly Property Term4InvoiceLineID_Cost_Formatted As String
-    Get
-      Dim result As String = ""
-      If UserGetFormattedValue("Term4InvoiceLineID_Cost", result) Then Return result
-      Return String.Format("{0:c}", Term4InvoiceLineID_Cost)
-    End Get
-  End Property
 
-  Public ReadOnly Property Term4InvoiceLineID_Cost_Label As String
-    Get
-      Dim result As String = ""
-      If UserGetLabelDsc("Term4InvoiceLineID_Cost", result) Then Return result
-      Return XperiosLanguage.GetLanguageString("Cost", "Cost")
-    End Get
-  End Property
 
-  Public ReadOnly Property Term4InvoiceLineID_Cost_Visible As Boolean
-    Get
-      Select Case UserCodeCheckVisibility("Term4InvoiceLineID_Cost")
-        Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-        Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-        Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-      Select Case ViewMode
-       Case TortenixCoreEnums.TModeEnum.xView
-        If Term4InvoiceLineID_Cost = Nothing Then Return False
-        Return True
-      End Select
-          Return True
-      End Select
-      Return False
-    End Get
-  End Property
 
-  <VSEditor("tblDLInvoiceLine", "Subsidy")> _
-  Public ReadOnly Property Term4InvoiceLineID_Subsidy As System.Nullable(Of System.Guid)
-    Get
-      If Bootstrapper.IsDesignMode Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
-      Dim o = Term4InvoiceLineID_DLInvoiceLineLK
-      If o Is Nothing Then Return Nothing
-      Return o.Subsidy
-    End Get
-  End Property
 
-  Public ReadOnly Property Term4InvoiceLineID_Subsidy_Label As String
-    Get
-      Dim result As String = ""
-      If UserGetLabelDsc("Term4InvoiceLineID_Subsidy", result) Then Return result
-      Return XperiosLanguage.GetLanguageString("Subsidy", "Subsidy")
-    End Get
-  End Property
 
-  Public ReadOnly Property Term4InvoiceLineID_Subsidy_Visible As Boolean
-    Get
-      Select Case UserCodeCheckVisibility("Term4InvoiceLineID_Subsidy")
-        Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-        Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-        Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-      Select Case ViewMode
-       Case TortenixCoreEnums.TModeEnum.xView
-        If Term4InvoiceLineID_Subsidy Is Nothing Then Return False
-        Return True
-      End Select
-          Return True
-      End Select
-      Return False
-    End Get
-  End Property
 
 End Class

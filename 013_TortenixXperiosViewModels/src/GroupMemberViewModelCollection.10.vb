@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class GroupMemberViewModelCollection
-    Inherits ViewModelListCollection(Of GroupMemberViewModel, GroupMemberModel)
 
 #Region " Methods "
 

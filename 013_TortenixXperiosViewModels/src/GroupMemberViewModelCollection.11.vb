@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class GroupMemberViewModelCollection
-    Inherits ViewModelCollectionBase
 
     ''' <summary>
     ''' Every loader here runs the same steps in the same order: fetch by one Guid, load the list,

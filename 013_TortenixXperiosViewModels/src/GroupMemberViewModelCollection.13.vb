@@ -8,7 +8,6 @@ Imports Tortenix.Xperios.Models
 #End Region
 
 Partial Public Class GroupMemberViewModelCollection
-    Inherits Global.Tortenix.Xperios.ViewModels.ModelViewModelBaseCollection(Of GroupMemberModel, GroupMemberViewModel)
 
 #Region " Model Loading Priamry Methods "
 

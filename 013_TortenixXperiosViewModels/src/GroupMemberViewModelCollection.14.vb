@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class GroupMemberViewModelCollection
-  Inherits ViewModelCollectionBase(Of GroupMemberModel, IPupilActivityViewModel, GroupMemberViewModelCollection)
 
 #Region " Instance properties and declarations "
 

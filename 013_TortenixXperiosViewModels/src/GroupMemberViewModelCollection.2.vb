@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports System.Linq
 
 Partial Public Class GroupMemberViewModelCollection
-    Inherits PupilActivitySubVmCollectionBase
 
 #Region "LAZY-LOADING"
 

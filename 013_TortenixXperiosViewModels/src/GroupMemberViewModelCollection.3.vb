@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class GroupMemberViewModelCollection
-    Inherits ListBaseViewModel(Of GroupMemberViewModel)
 
     ''' <summary>
     ''' Loads the members for one invited audition applicant. The booker and bursary lookups

@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Core
 
 Partial Public Class GroupMemberViewModelCollection
 
-    Inherits ListBaseViewModel
 
 #Region "Methods"
 

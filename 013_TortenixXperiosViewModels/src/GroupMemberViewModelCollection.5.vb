@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class GroupMemberViewModelCollection
-    Inherits ListViewModelBase(Of IPupilActivityViewModel)
 
 #Region "Public Methods | Sub | Populate Collection"
 

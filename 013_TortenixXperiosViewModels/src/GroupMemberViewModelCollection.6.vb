@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Models
 
 
 Partial Public Class GroupMemberViewModelCollection
-    Inherits BaseListViewModelCollection(Of GroupMemberViewModelCollection, GroupMemberViewModel)
 
 #Region "Dataload - LOOKUP"
 

@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class GroupMemberViewModelCollection 
-    Inherits ListClientViewModelCollection
 
     ''' <summary>
     ''' The reply is returned whether or not it succeeded. The list is only replaced when the call

@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Client
 
 Partial Public Class GroupMemberViewModelCollection
-    Inherits XporiosViewModelCollection(Of GroupMemberViewModel, GroupMemberModel)
 
 #Region "Methods - Load>"
 

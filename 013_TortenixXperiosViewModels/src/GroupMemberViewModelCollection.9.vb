@@ -8,7 +8,6 @@ Imports VelneNor.SDKCore.Data.ViewModels
 Imports System.ComponentModel.DataAnnotations
 
 Partial Public Class GroupMemberViewModelCollection
-    Inherits CollectionViewModelBase(Of GroupMemberViewModel, GroupMemberModel)
 
 
 #Region "Methods"

@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public Class GroupMemberViewModelCollection
-    Inherits ListCollectionBaseViewModel
 
 #Region "Constructors"
     ''' <summary>

@@ -86,21 +86,7 @@ Partial Public Class GroupMemberViewModel
         End Set
     End Property
 
-    ''' <summary>
-    ''' The base class reads the lookup resolved by ServiceType_ServiceTypeLK through this
-    ''' override.
-    ''' </summary>
-    Protected Friend Overrides ReadOnly Property LKServiceTypeViewModel() As LKServiceTypeViewModel
-        Get
-            Return Me.ServiceType_ServiceTypeLK
-        End Get
-    End Property
 
-    Protected Friend Overrides ReadOnly Property ServiceTypeCategory As ServiceTypeModel.ServiceTypeCategoryEnum
-        Get
-            Return ServiceTypeModel.ServiceTypeCategoryEnum.GroupMember
-        End Get
-    End Property
 
 #End Region
 
@@ -109,13 +95,6 @@ Partial Public Class GroupMemberViewModel
 
 #Region "Methods"
 
-    ''' <summary>
-    ''' Populate used lookup items
-    ''' </summary>
-    ''' <returns></returns>
-    Private Overloads Function LoadLookupsAsync() As Task(Of Boolean)
-        Return MyBase.LoadLookupsAsync
-    End Function
 
     Private Async Function AuditionApplicant_LookupAsync() As Task
         ' Calls the server only when nothing is cached or the cached applicant ID differs from

@@ -3,7 +3,7 @@ Imports Tortenix.Core
 Imports Tortenix.Core.ViewModels
 Imports Tortenix.Xperios.Shared.ViewModels
 
-Partial Public Class GroupMemberViewModel : Inherits PupilActivityViewModel
+Partial Public Class GroupMemberViewModel
 
 #Region "Properties"
 #Region "GroupID - LKGroup Properties"

@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public Class GroupViewModel
-    Inherits Tortenix.Xperios.ViewModels.RecordCardBaseViewModel(Of Tortenix.Xperios.Models.GroupModel)
     Implements Tortenix.Xperios.ViewModels.IPupilActivityParentViewModel
     Implements Tortenix.Xperios.ViewModels.IActivityServiceViewModel
 

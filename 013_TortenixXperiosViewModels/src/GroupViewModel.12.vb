@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.ViewModels.Bootstrapper
 Imports SkiaSharp
 
 Partial Public Class GroupViewModel
-    Inherits RecordCardBaseViewModel(Of GroupModel)
     Implements IPupilActivityParentViewModel, IActivityServiceViewModel
 
 

@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Client.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class GroupViewModel
-    Inherits RecordCardBaseViewModel(Of GroupModel)
     Implements IPupilActivityParentViewModel, IActivityServiceViewModel
 
 #Region "Variables"

@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.Models
 Imports VelneNor.SDKCore
 
 Partial Public Class GroupViewModel
-    Inherits RecordCardBaseViewModel(Of GroupModel)
     Implements IPupilActivityParentViewModel, IActivityServiceViewModel
 
     Public ReadOnly Property Billing_Header As String

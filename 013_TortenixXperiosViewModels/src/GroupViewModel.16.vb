@@ -7,7 +7,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Core.DataEnums
 
 Partial Public Class GroupViewModel
-  Inherits RecordCardBaseViewModel(Of Models.GroupModel)
   Implements IPupilActivityParentViewModel
   Implements IActivityServiceViewModel
 

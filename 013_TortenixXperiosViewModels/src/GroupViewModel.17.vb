@@ -11,7 +11,6 @@ Imports Tortenix.Xperios.Core.DataEnums
 ''' Group
 ''' </summary>
 Partial Public Class GroupViewModel
-    Inherits RecordCardBaseViewModel(Of GroupModel)
     Implements IPupilActivityParentViewModel, IActivityServiceViewModel
 
 

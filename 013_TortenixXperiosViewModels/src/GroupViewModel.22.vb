@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class GroupViewModel
-    Inherits RecordCardBaseViewModel(Of GroupModel)
     Implements IPupilActivityParentViewModel, IActivityServiceViewModel
 
 #Region "Lookup List Properties"
@@ -198,15 +197,6 @@ Partial Public Class GroupViewModel
             End If
         End Set
     End Property
-    ''' <summary>
-    ''' This passes the current selection back to SetCurrentListItemAsync so the same activity
-    ''' is set again for the newly chosen tab. Overrides replace this step.
-    ''' </summary>
-    Public Overridable Async Function ActivityTabIndexChangedAsync() As Task
-
-        Await PupilActivityViewModelCollection.SetCurrentListItemAsync(PupilActivityViewModelCollection.CurrentListSelectedItem)
-
-    End Function
 
     Private Async Function PupilActivityViewModelCollection_OnFilteredListChanged() As Task Handles PupilActivityViewModelCollection.OnFilteredListChanged
 

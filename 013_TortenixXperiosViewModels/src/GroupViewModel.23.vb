@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Client.Utility
 Imports Tortenix.Xperios.Models
 
 Partial Public Class GroupViewModel
-    Inherits RecordCardBaseViewModel(Of GroupModel)
     Implements IPupilActivityParentViewModel, IActivityServiceViewModel
 
     Public Enum MembersTabIndexEnum

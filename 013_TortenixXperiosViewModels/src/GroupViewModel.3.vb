@@ -9,7 +9,6 @@ Imports Tortenix.Xperios.DataProxy
 
 
 Partial Public Class GroupViewModel 
-    Inherits Tortenix.Xperios.ViewModels.RecordCardBaseViewModel(Of Tortenix.Xperios.Models.GroupModel)
     Implements IActivityServiceViewModel
     Implements IPupilActivityParentViewModel
 

@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class GroupViewModel
-	Inherits RecordCardBaseViewModel(Of GroupModel)
 	Implements IPupilActivityParentViewModel, IActivityServiceViewModel
 
 #Region "Activity Rate"

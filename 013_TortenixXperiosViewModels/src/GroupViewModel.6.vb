@@ -6,7 +6,6 @@ Imports System.ComponentModel.DataAnnotations
 Imports Tortenix.Xperios.Classes
 
 Partial Public Class GroupViewModel
-    Inherits RecordCardBaseViewModel(Of GroupModel)
     Implements IPupilActivityParentViewModel
     Implements IActivityServiceViewModel
 

@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class GroupViewModel
-    Inherits RecordCardBaseViewModel(Of GroupModel)
 
     ''' <summary>
     ''' Visibility rule used throughout this class. A user-code Hide or Show decision always

@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Client
 Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 Partial Public Class GroupViewModel
-	Inherits Core.RecordCardBaseViewModel(Of Models.GroupModel)
 	Implements IPupilActivityParentViewModel
 	Implements IActivityServiceViewModel
 

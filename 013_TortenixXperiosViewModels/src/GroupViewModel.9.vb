@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class GroupViewModel
-    Inherits RecordCardBaseViewModel(Of Tortenix.Xperios.Models.GroupModel)
     Implements IPupilActivityParentViewModel, IActivityServiceViewModel
 
 #Region "Parent 54: ServiceType_ServiceTypeLK"

@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports TortenixModels = Tortenix.Xperios.Models
 
 Partial Public Class GroupViewModel
-    Inherits RecordCardBaseViewModel(Of TortenixModels.GroupModel)
     Implements IPupilActivityParentViewModel
     Implements IActivityServiceViewModel
 

@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.ViewModels.XperiosLanguage
 
 Partial Public Class HireViewModel
-    Inherits PupilActivityViewModel
 
 #Region "Properties"
 

@@ -2,49 +2,12 @@ Imports System.Runtime.CompilerServices
 Imports Tortenix.Xperios.Core
 
 Partial Public Class HireViewModel
-    Inherits PupilActivityViewModel
 
 #Region "Term6InvoiceLineID_Prototypes"
 
 
 #Region "Term6InvoiceLineID_tblDLInvoiceLineLK_Bursary1Amt"
 
-    Public ReadOnly Property Term6InvoiceLineID_Bursary1Amt_Visible As Boolean
-        Get
-
-            ' The override key is a string literal, so renaming the property does not change
-            ' the name this setting is looked up by.
-            Select Case UserCodeCheckVisibility("Term6InvoiceLineID_Bursary1Amt")
-
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
-                    Return False
-
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show
-                    Return True
-
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    ' In insert mode Bursary1Amt is hidden while it is zero. Outside insert
-                    ' mode it always shows unless a user setting hides it.
-                    If ViewMode = TortenixCoreEnums.ViewMode.INSERT Then
-                        If Term6InvoiceLineID_Bursary1Amt = 0 Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-
-                Case Else
-
-
-                    ' Any other CheckVisibilityEnum value hides the field.
-                    Return False
-            End Select
-
-        End Get
-
-    End Property
 
 
 #End Region
@@ -52,99 +15,9 @@ Partial Public Class HireViewModel
 
 #Region "Term6InvoiceLineID_tblDLInvoiceLineLK_Bursary2Amt"
 
-    ''' <summary>
-    ''' ReadOnly property to gain access to the Bursary2Amt property from from tblDLInvoiceLine via the DLInvoiceLine linkMode
-    ''' </summary>
-    <VSEditor("tblDLInvoiceLine", "Bursary2Amt")>
-    Public ReadOnly Property Term6InvoiceLineID_Bursary2Amt As Decimal
-        Get
-
-            ' Design mode returns a fixed sample before the linked line is read, so the
-            ' designer can render the field with no data loaded. The sample 1 formats as one
-            ' currency unit.
-            If Bootstrapper.IsDesignMode Then
-                Return 1
-            End If
-
-            ' The linked line is fetched again on every read, and the Formatted and Visible
-            ' properties call this getter, so they fetch it again too.
-            Dim oItem As LKDLInvoiceLineViewModel = Me.Term6InvoiceLineID_DLInvoiceLineLK
-            ' Return Nothing converts to 0D here because the property is Decimal, so a missing
-            ' linked invoice line reads as zero. It then formats as a zero currency amount and
-            ' is hidden in insert mode by the visibility rule.
-            If oItem Is Nothing Then Return Nothing
-            Return oItem.Bursary2Amt
-
-        End Get
-
-    End Property
-
-    Public ReadOnly Property Term6InvoiceLineID_Bursary2Amt_Formatted As String
-        Get
-
-            Dim sCustom As String = ""
-            ' A user override takes precedence. When the call returns True, sCustom is
-            ' returned as given, even if empty, and the built-in format is used only when it
-            ' returns False.
-            If Not UserGetFormattedValue("Term6InvoiceLineID_Bursary2Amt", sCustom) Then
-                ' "{0:c}" uses the current culture's currency symbol and decimals. For
-                ' example, 12.5 shows as "£12.50" under en-GB and "$12.50" under en-US.
-                Return String.Format("{0:c}", Term6InvoiceLineID_Bursary2Amt)
-            End If
-            Return sCustom
-        End Get
-    End Property
-
-    Public ReadOnly Property Term6InvoiceLineID_Bursary2Amt_Label As String
-        Get
-            Dim sCustom As String = ""
-            ' A user caption comes first. Otherwise the language lookup uses key
-            ' "Bursary2Amt", with "Bursary 2 Amt" as the fallback text.
-            If Not UserGetLabelDsc("Term6InvoiceLineID_Bursary2Amt", sCustom) Then
-                Return XperiosLanguage.GetLanguageString("Bursary2Amt", "Bursary 2 Amt")
-            End If
-            Return sCustom
-        End Get
-    End Property
-
-    Public ReadOnly Property Term6InvoiceLineID_Bursary2Amt_Visible As Boolean
-        Get
-
-            ' A user setting wins: Hide and Show are final, and only Notspecified falls back
-            ' to the data rule below.
-            Select Case UserCodeCheckVisibility("Term6InvoiceLineID_Bursary2Amt")
-
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
-                    Return False
-
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show
-                    Return True
-
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    ' In insert mode the field stays hidden while it is zero, so a new record
-                    ' shows only figures that are already filled in. In every other view mode
-                    ' it is always shown, zero or not.
-                    If ViewMode = TortenixCoreEnums.ViewMode.INSERT Then
-                        If Term6InvoiceLineID_Bursary2Amt = 0 Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-
-                Case Else
 
 
-                    ' Any CheckVisibilityEnum value besides the three handled above hides the
-                    ' field.
-                    Return False
-            End Select
 
-        End Get
-
-    End Property
 
 
 #End Region
@@ -152,72 +25,8 @@ Partial Public Class HireViewModel
 
 #Region "Term6InvoiceLineID_tblDLInvoiceLineLK_Remission"
 
-    ''' <summary>
-    ''' ReadOnly property to gain access to the Remission property from from tblDLInvoiceLine via the DLInvoiceLine linkMode
-    ''' </summary>
-    <VSEditor("tblDLInvoiceLine", "Remission")>
-    Public ReadOnly Property Term6InvoiceLineID_Remission As System.Guid?
-        Get
-
-            ' Design mode returns a parsed fixed Guid, so the field counts as set and stays
-            ' visible in the designer.
-            If Bootstrapper.IsDesignMode Then
-                Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
-            End If
-
-            Dim oItem As LKDLInvoiceLineViewModel = Me.Term6InvoiceLineID_DLInvoiceLineLK
-            ' Guid? keeps Nothing as a real null, so a missing linked line and a line with no
-            ' remission look the same to callers.
-            If oItem Is Nothing Then Return Nothing
-            Return oItem.Remission
-
-        End Get
-
-    End Property
-
-    Public ReadOnly Property Term6InvoiceLineID_Remission_Label As String
-        Get
-            Dim sCustom As String = ""
-            If Not UserGetLabelDsc("Term6InvoiceLineID_Remission", sCustom) Then
-                Return XperiosLanguage.GetLanguageString("Remission", "Remission")
-            End If
-            Return sCustom
-        End Get
-    End Property
-
-    Public ReadOnly Property Term6InvoiceLineID_Remission_Visible As Boolean
-        Get
-
-            Select Case UserCodeCheckVisibility("Term6InvoiceLineID_Remission")
-
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
-                    Return False
-
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show
-                    Return True
-
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = TortenixCoreEnums.ViewMode.INSERT Then
-                        ' With no linked line or no remission the Guid? is Nothing and the
-                        ' field is hidden in insert mode. Any Guid value counts as set.
-                        If Term6InvoiceLineID_Remission Is Nothing Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-
-                Case Else
 
 
-                    Return False
-            End Select
-
-        End Get
-
-    End Property
 
 
 #End Region
@@ -225,81 +34,9 @@ Partial Public Class HireViewModel
 
 #Region "Term6InvoiceLineID_tblDLInvoiceLineLK_RemissionAmt"
 
-    ''' <summary>
-    ''' ReadOnly property to gain access to the RemissionAmt property from from tblDLInvoiceLine via the DLInvoiceLine linkMode
-    ''' </summary>
-    <VSEditor("tblDLInvoiceLine", "RemissionAmt")>
-    Public ReadOnly Property Term6InvoiceLineID_RemissionAmt As Decimal
-        Get
-
-            If Bootstrapper.IsDesignMode Then
-                Return 1
-            End If
-
-            Dim oItem As LKDLInvoiceLineViewModel = Me.Term6InvoiceLineID_DLInvoiceLineLK
-            ' A missing linked line gives a remission amount of 0, which hides the field in
-            ' insert mode and shows a zero currency amount elsewhere.
-            If oItem Is Nothing Then Return Nothing
-            Return oItem.RemissionAmt
-
-        End Get
-
-    End Property
-
-    Public ReadOnly Property Term6InvoiceLineID_RemissionAmt_Formatted As String
-        Get
-
-            Dim sCustom As String = ""
-            If Not UserGetFormattedValue("Term6InvoiceLineID_RemissionAmt", sCustom) Then
-                Return String.Format("{0:c}", Term6InvoiceLineID_RemissionAmt)
-            End If
-            Return sCustom
-        End Get
-    End Property
-
-    Public ReadOnly Property Term6InvoiceLineID_RemissionAmt_Label As String
-        Get
-            Dim sCustom As String = ""
-            If Not UserGetLabelDsc("Term6InvoiceLineID_RemissionAmt", sCustom) Then
-                Return XperiosLanguage.GetLanguageString("RemissionAmt", "Remission Amt")
-            End If
-            Return sCustom
-        End Get
-    End Property
-
-    Public ReadOnly Property Term6InvoiceLineID_RemissionAmt_Visible As Boolean
-        Get
-
-            Select Case UserCodeCheckVisibility("Term6InvoiceLineID_RemissionAmt")
-
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
-                    Return False
-
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show
-                    Return True
-
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = TortenixCoreEnums.ViewMode.INSERT Then
-                        ' In insert mode a zero remission amount hides the field, whether it
-                        ' came from the record or from a missing linked line.
-                        If Term6InvoiceLineID_RemissionAmt = 0 Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-
-                Case Else
 
 
-                    Return False
-            End Select
 
-        End Get
-
-    End Property
 
 
 #End Region
@@ -307,68 +44,8 @@ Partial Public Class HireViewModel
 
 #Region "Term6InvoiceLineID_tblDLInvoiceLineLK_DiscountCodeID"
 
-    ''' <summary>
-    ''' ReadOnly property to gain access to the DiscountCodeID property from from tblDLInvoiceLine via the DLInvoiceLine linkMode
-    ''' </summary>
-    <VSEditor("tblDLInvoiceLine", "DiscountCodeID")>
-    Public ReadOnly Property Term6InvoiceLineID_DiscountCodeID As System.Guid?
-        Get
-
-            If Bootstrapper.IsDesignMode Then
-                Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
-            End If
-
-            Dim oItem As LKDLInvoiceLineViewModel = Me.Term6InvoiceLineID_DLInvoiceLineLK
-            If oItem Is Nothing Then Return Nothing
-            Return oItem.DiscountCodeID
-
-        End Get
-
-    End Property
-
-    Public ReadOnly Property Term6InvoiceLineID_DiscountCodeID_Label As String
-        Get
-            Dim sCustom As String = ""
-            If Not UserGetLabelDsc("Term6InvoiceLineID_DiscountCodeID", sCustom) Then
-                Return XperiosLanguage.GetLanguageString("DiscountCodeID", "Discount Code ID")
-            End If
-            Return sCustom
-        End Get
-    End Property
-
-    Public ReadOnly Property Term6InvoiceLineID_DiscountCodeID_Visible As Boolean
-        Get
-
-            Select Case UserCodeCheckVisibility("Term6InvoiceLineID_DiscountCodeID")
-
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
-                    Return False
-
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show
-                    Return True
-
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = TortenixCoreEnums.ViewMode.INSERT Then
-                        ' A discount code counts as set whenever the Guid? has a value. A
-                        ' missing linked line hides it in insert mode.
-                        If Term6InvoiceLineID_DiscountCodeID Is Nothing Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-
-                Case Else
 
 
-                    Return False
-            End Select
-
-        End Get
-
-    End Property
 
 
 #End Region
@@ -376,81 +53,9 @@ Partial Public Class HireViewModel
 
 #Region "Term6InvoiceLineID_tblDLInvoiceLineLK_DiscountCodeAmt"
 
-    ''' <summary>
-    ''' ReadOnly property to gain access to the DiscountCodeAmt property from from tblDLInvoiceLine via the DLInvoiceLine linkMode
-    ''' </summary>
-    <VSEditor("tblDLInvoiceLine", "DiscountCodeAmt")>
-    Public ReadOnly Property Term6InvoiceLineID_DiscountCodeAmt As Decimal
-        Get
-
-            If Bootstrapper.IsDesignMode Then
-                Return 1
-            End If
-
-            Dim oItem As LKDLInvoiceLineViewModel = Me.Term6InvoiceLineID_DLInvoiceLineLK
-            ' A missing linked line gives 0 here, the same value as a discount code with no
-            ' amount.
-            If oItem Is Nothing Then Return Nothing
-            Return oItem.DiscountCodeAmt
-
-        End Get
-
-    End Property
-
-    Public ReadOnly Property Term6InvoiceLineID_DiscountCodeAmt_Formatted As String
-        Get
-
-            Dim sCustom As String = ""
-            If Not UserGetFormattedValue("Term6InvoiceLineID_DiscountCodeAmt", sCustom) Then
-                Return String.Format("{0:c}", Term6InvoiceLineID_DiscountCodeAmt)
-            End If
-            Return sCustom
-        End Get
-    End Property
-
-    Public ReadOnly Property Term6InvoiceLineID_DiscountCodeAmt_Label As String
-        Get
-            Dim sCustom As String = ""
-            If Not UserGetLabelDsc("Term6InvoiceLineID_DiscountCodeAmt", sCustom) Then
-                Return XperiosLanguage.GetLanguageString("DiscountCodeAmt", "Discount Code Amt")
-            End If
-            Return sCustom
-        End Get
-    End Property
-
-    Public ReadOnly Property Term6InvoiceLineID_DiscountCodeAmt_Visible As Boolean
-        Get
-
-            Select Case UserCodeCheckVisibility("Term6InvoiceLineID_DiscountCodeAmt")
-
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
-                    Return False
-
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show
-                    Return True
-
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = TortenixCoreEnums.ViewMode.INSERT Then
-                        ' In insert mode a zero discount code amount hides the field, even
-                        ' when a discount code ID is set.
-                        If Term6InvoiceLineID_DiscountCodeAmt = 0 Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-
-                Case Else
 
 
-                    Return False
-            End Select
 
-        End Get
-
-    End Property
 
 
 #End Region
@@ -458,74 +63,8 @@ Partial Public Class HireViewModel
 
 #Region "Term6InvoiceLineID_tblDLInvoiceLineLK_DiscountDsc"
 
-    ''' <summary>
-    ''' ReadOnly property to gain access to the DiscountDsc property from from tblDLInvoiceLine via the DLInvoiceLine linkMode
-    ''' </summary>
-    <VSEditor("tblDLInvoiceLine", "DiscountDsc", MaxLength:=255)>
-    Public ReadOnly Property Term6InvoiceLineID_DiscountDsc As String
-        Get
-
-            If Bootstrapper.IsDesignMode Then
-                Return "(DiscountDsc Value)"
-            End If
-
-            Dim oItem As LKDLInvoiceLineViewModel = Me.Term6InvoiceLineID_DLInvoiceLineLK
-            ' A missing linked line gives Nothing rather than "", which the visibility check
-            ' below still treats as empty.
-            If oItem Is Nothing Then Return Nothing
-            Return oItem.DiscountDsc
-
-        End Get
-
-    End Property
-
-    Public ReadOnly Property Term6InvoiceLineID_DiscountDsc_Label As String
-        Get
-            Dim sCustom As String = ""
-            If Not UserGetLabelDsc("Term6InvoiceLineID_DiscountDsc", sCustom) Then
-                ' The fallback caption "Discount" matches the Discount field's fallback, so
-                ' both can read "Discount" on screen unless translated or overridden. Their
-                ' language keys differ, so each can be translated separately.
-                Return XperiosLanguage.GetLanguageString("DiscountDsc", "Discount")
-            End If
-            Return sCustom
-        End Get
-    End Property
-
-    Public ReadOnly Property Term6InvoiceLineID_DiscountDsc_Visible As Boolean
-        Get
-
-            Select Case UserCodeCheckVisibility("Term6InvoiceLineID_DiscountDsc")
-
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
-                    Return False
-
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show
-                    Return True
-
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = TortenixCoreEnums.ViewMode.INSERT Then
-                        ' VB's string = operator treats Nothing as equal to "", so in insert
-                        ' mode both a missing linked line and an empty description hide the
-                        ' field.
-                        If Term6InvoiceLineID_DiscountDsc = "" Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-
-                Case Else
 
 
-                    Return False
-            End Select
-
-        End Get
-
-    End Property
 
 
 #End Region
@@ -767,81 +306,9 @@ Partial Public Class HireViewModel
 
 #Region "Term6InvoiceLineID_tblDLInvoiceLineLK_SiblingDiscount"
 
-    ''' <summary>
-    ''' ReadOnly property to gain access to the SiblingDiscount property from from tblDLInvoiceLine via the DLInvoiceLine linkMode
-    ''' </summary>
-    <VSEditor("tblDLInvoiceLine", "SiblingDiscount")>
-    Public ReadOnly Property Term6InvoiceLineID_SiblingDiscount As Decimal
-        Get
-
-            If Bootstrapper.IsDesignMode Then
-                Return 1
-            End If
-
-            Dim oItem As LKDLInvoiceLineViewModel = Me.Term6InvoiceLineID_DLInvoiceLineLK
-            ' A missing linked line gives 0, so in insert mode the sibling discount hides just
-            ' as it would for a real zero.
-            If oItem Is Nothing Then Return Nothing
-            Return oItem.SiblingDiscount
-
-        End Get
-
-    End Property
-
-    Public ReadOnly Property Term6InvoiceLineID_SiblingDiscount_Formatted As String
-        Get
-
-            Dim sCustom As String = ""
-            If Not UserGetFormattedValue("Term6InvoiceLineID_SiblingDiscount", sCustom) Then
-                Return String.Format("{0:c}", Term6InvoiceLineID_SiblingDiscount)
-            End If
-            Return sCustom
-        End Get
-    End Property
-
-    Public ReadOnly Property Term6InvoiceLineID_SiblingDiscount_Label As String
-        Get
-            Dim sCustom As String = ""
-            If Not UserGetLabelDsc("Term6InvoiceLineID_SiblingDiscount", sCustom) Then
-                Return XperiosLanguage.GetLanguageString("SiblingDiscount", "Sibling Discount")
-            End If
-            Return sCustom
-        End Get
-    End Property
-
-    Public ReadOnly Property Term6InvoiceLineID_SiblingDiscount_Visible As Boolean
-        Get
-
-            Select Case UserCodeCheckVisibility("Term6InvoiceLineID_SiblingDiscount")
-
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
-                    Return False
-
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show
-                    Return True
-
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = TortenixCoreEnums.ViewMode.INSERT Then
-                        ' In insert mode a zero sibling discount hides the field even when
-                        ' SiblingDiscountType holds a code.
-                        If Term6InvoiceLineID_SiblingDiscount = 0 Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-
-                Case Else
 
 
-                    Return False
-            End Select
 
-        End Get
-
-    End Property
 
 
 #End Region
@@ -1000,26 +467,6 @@ Partial Public Class HireViewModel
 
 #Region "Term6InvoiceLineID_tblDLInvoiceLineLK_MultiDiscount"
 
-    ''' <summary>
-    ''' ReadOnly property to gain access to the MultiDiscount property from from tblDLInvoiceLine via the DLInvoiceLine linkMode
-    ''' </summary>
-    <VSEditor("tblDLInvoiceLine", "MultiDiscount")>
-    Public ReadOnly Property Term6InvoiceLineID_MultiDiscount As Decimal
-        Get
-
-            If Bootstrapper.IsDesignMode Then
-                Return 1
-            End If
-
-            Dim oItem As LKDLInvoiceLineViewModel = Me.Term6InvoiceLineID_DLInvoiceLineLK
-            ' A missing linked line gives 0, so the multi discount hides in insert mode just
-            ' as a real zero would.
-            If oItem Is Nothing Then Return Nothing
-            Return oItem.MultiDiscount
-
-        End Get
-
-    End Property
 
     Public ReadOnly Property Term6InvoiceLineID_MultiDiscount_Formatted As String
         Get

@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class HireViewModel
-    Inherits PupilActivityViewModel
 
 
     '
@@ -842,24 +841,6 @@ Partial Public Class HireViewModel
         End Get
     End Property
 
-    ''' <summary>
-    ''' Pulls the LK data from the DB
-    ''' </summary>
-    Public Async Function EnsureTransferedFrom_HireLKLoadedAsync() As Task
-
-        ' The lambda reads Term6InvoiceLineID_SourceID when the task runs on a thread-pool thread,
-        ' not when this method is entered. The key used is therefore whatever the lookup holds at
-        ' that moment.
-        Await Task.Run(Sub()
-                           ' Term6InvoiceLineID_SourceID.Value throws InvalidOperationException
-                           ' when the source ID has no value. Because the call sits inside
-                           ' Task.Run, that exception faults the returned task and is raised at
-                           ' the caller's Await, not when this method is first called.
-                           Dim zData = DBQueryRunner.EnsureLKDataAsync("tblDLInvoiceLine", Term6InvoiceLineID_SourceID.Value)
-                       End Sub)
-
-
-    End Function
 
 
 End Class

@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public Class HireViewModel
-    Inherits PupilActivityViewModel
 
     ''' <summary>
     ''' Each invoice line field has a value, a _Label, a _Visible flag and, for amounts, a

@@ -11,7 +11,6 @@ Imports Tortenix.Xperios.Data.Models
 
 Partial Public Class HireViewModel
 
-  Inherits PupilActivityViewModel
 
 
 #Region "TransferedFrom_SiblingDiscountValue"
@@ -476,299 +475,50 @@ Partial Public Class HireViewModel
 
 
 #Region "TransferedFrom_PupilID"
-  <VSEditor("tblHire", "PupilID")> Public ReadOnly Property TransferedFrom_PupilID As Guid?
-    Get
 
-      ' In design mode a Guid is returned rather than Nothing, so the designer shows the field
-      ' under the Insert-mode rule.
-      If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
 
-      Dim aLK As LKHireViewModel = Me.TransferedFrom_HireLK
-      If aLK Is Nothing Then Return Nothing
-      Return aLK.PupilID
-
-    End Get
-  End Property
-
-  Public ReadOnly Property TransferedFrom_PupilID_Label As String
-    Get
-      Dim ret As String = ""
-      If UserGetLabelDsc("TransferedFrom_PupilID", ret) Then Return ret
-      Return XperiosLanguage.GetLanguageString("PupilID", "Pupil ID")
-    End Get
-  End Property
-
-  Public ReadOnly Property TransferedFrom_PupilID_Visible As Boolean
-    Get
-      Select Case UserCodeCheckVisibility("TransferedFrom_PupilID")
-        Case Core.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-        Case Core.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-        Case Else
-          If ViewMode = Data.Core.TortenixCRUDViewEnum.Insert Then
-            ' A Guid? is hidden only when it has no value. In Insert mode a source hire with a
-            ' PupilID set keeps the field shown.
-            If TransferedFrom_PupilID Is Nothing Then Return False Else Return True
-          Else
-            Return True
-          End If
-      End Select
-      Return False
-    End Get
-  End Property
 
 #End Region
 
 
 #Region "TransferedFrom_LinkedHire"
-  <VSEditor("tblHire", "LinkedHire")> Public ReadOnly Property TransferedFrom_LinkedHire As Boolean
-    Get
 
-      If Bootstrapper.IsDesignMode Then Return False
 
-      Dim aLK As LKHireViewModel = Me.TransferedFrom_HireLK
-      ' With no source hire this reads False, which looks the same as a source hire whose flag is
-      ' False.
-      If aLK Is Nothing Then Return False
-      Return aLK.LinkedHire
-
-    End Get
-  End Property
-
-  Public ReadOnly Property TransferedFrom_LinkedHire_Label As String
-    Get
-      Dim ret As String = ""
-      If UserGetLabelDsc("TransferedFrom_LinkedHire", ret) Then Return ret
-      Return XperiosLanguage.GetLanguageString("LinkedHire", "Linked Hire")
-    End Get
-  End Property
-
-  Public ReadOnly Property TransferedFrom_LinkedHire_Visible As Boolean
-    Get
-      Select Case UserCodeCheckVisibility("TransferedFrom_LinkedHire")
-        Case Core.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-        Case Core.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-        Case Else
-          ' No view mode is tested, so unless user code hides it the flag is shown in every mode.
-          ' That includes Insert with no source hire, where the value is only the False default.
-          Select Case ViewMode
-            Case Else : Return True
-          End Select
-      End Select
-      Return False
-    End Get
-  End Property
 
 #End Region
 
 
 #Region "TransferedFrom_ResourcesAssigned"
-  <VSEditor("tblHire", "ResourcesAssigned")> Public ReadOnly Property TransferedFrom_ResourcesAssigned As Boolean
-    Get
 
-      If Bootstrapper.IsDesignMode Then Return False
 
-      Dim aLK As LKHireViewModel = Me.TransferedFrom_HireLK
-      If aLK Is Nothing Then Return False
-      Return aLK.ResourcesAssigned
-
-    End Get
-  End Property
-
-  Public ReadOnly Property TransferedFrom_ResourcesAssigned_Label As String
-    Get
-      Dim ret As String = ""
-      If UserGetLabelDsc("TransferedFrom_ResourcesAssigned", ret) Then Return ret
-      Return XperiosLanguage.GetLanguageString("ResourcesAssigned", "Resources Assigned")
-    End Get
-  End Property
-
-  Public ReadOnly Property TransferedFrom_ResourcesAssigned_Visible As Boolean
-    Get
-      Select Case UserCodeCheckVisibility("TransferedFrom_ResourcesAssigned")
-        Case Core.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-        Case Core.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-        Case Else
-          ' Like LinkedHire, this is shown in every view mode unless user code hides it, even when
-          ' there is no source hire.
-          Select Case ViewMode
-            Case Else : Return True
-          End Select
-      End Select
-      Return False
-    End Get
-  End Property
 
 #End Region
 
 
 #Region "TransferedFrom_AcademicYear"
-  ''' <summary>
-  ''' Same lookup as PupilID: Nothing when no transferred-from hire is loaded, otherwise the source
-  ''' hire's value.
-  ''' </summary>
-  <VSEditor("tblHire", "AcademicYear")> Public ReadOnly Property TransferedFrom_AcademicYear As Guid?
-    Get
 
-      If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
 
-      Dim aLK As LKHireViewModel = Me.TransferedFrom_HireLK
-      If aLK Is Nothing Then Return Nothing
-      Return aLK.AcademicYear
-
-    End Get
-  End Property
-
-  Public ReadOnly Property TransferedFrom_AcademicYear_Label As String
-    Get
-      Dim ret As String = ""
-      If UserGetLabelDsc("TransferedFrom_AcademicYear", ret) Then Return ret
-      Return XperiosLanguage.GetLanguageString("AcademicYear", "Academic Year")
-    End Get
-  End Property
-
-  Public ReadOnly Property TransferedFrom_AcademicYear_Visible As Boolean
-    Get
-      Select Case UserCodeCheckVisibility("TransferedFrom_AcademicYear")
-        Case Core.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-        Case Core.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-        Case Else
-          If ViewMode = Data.Core.TortenixCRUDViewEnum.Insert Then
-            ' Only a missing value hides the academic year in Insert mode; any Guid keeps it
-            ' shown.
-            If TransferedFrom_AcademicYear Is Nothing Then Return False Else Return True
-          Else
-            Return True
-          End If
-      End Select
-      Return False
-    End Get
-  End Property
 
 #End Region
 
 
 #Region "TransferedFrom_Term1InvoiceLineID"
-  ''' <summary>
-  ''' Each term's invoice line is read separately from the source hire, and any of them may be
-  ''' Nothing.
-  ''' </summary>
-  <VSEditor("tblHire", "Term1InvoiceLineID")> Public ReadOnly Property TransferedFrom_Term1InvoiceLineID As Guid?
-    Get
 
-      If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
 
-      Dim aLK As LKHireViewModel = Me.TransferedFrom_HireLK
-      If aLK Is Nothing Then Return Nothing
-      Return aLK.Term1InvoiceLineID
-
-    End Get
-  End Property
-
-  Public ReadOnly Property TransferedFrom_Term1InvoiceLineID_Label As String
-    Get
-      Dim ret As String = ""
-      If UserGetLabelDsc("TransferedFrom_Term1InvoiceLineID", ret) Then Return ret
-      Return XperiosLanguage.GetLanguageString("Term1InvoiceLineID", "Term 1 Invoice Line ID")
-    End Get
-  End Property
-
-  Public ReadOnly Property TransferedFrom_Term1InvoiceLineID_Visible As Boolean
-    Get
-      Select Case UserCodeCheckVisibility("TransferedFrom_Term1InvoiceLineID")
-        Case Core.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-        Case Core.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-        Case Else
-          If ViewMode = Data.Core.TortenixCRUDViewEnum.Insert Then
-            ' Each term is checked on its own, so in Insert mode only the terms that have an
-            ' invoice line on the source hire are shown.
-            If TransferedFrom_Term1InvoiceLineID Is Nothing Then Return False Else Return True
-          Else
-            Return True
-          End If
-      End Select
-      Return False
-    End Get
-  End Property
 
 #End Region
 
 
 #Region "TransferedFrom_Term2InvoiceLineID"
-  <VSEditor("tblHire", "Term2InvoiceLineID")> Public ReadOnly Property TransferedFrom_Term2InvoiceLineID As Guid?
-    Get
 
-      If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
 
-      Dim aLK As LKHireViewModel = Me.TransferedFrom_HireLK
-      If aLK Is Nothing Then Return Nothing
-      Return aLK.Term2InvoiceLineID
-
-    End Get
-  End Property
-
-  Public ReadOnly Property TransferedFrom_Term2InvoiceLineID_Label As String
-    Get
-      Dim ret As String = ""
-      If UserGetLabelDsc("TransferedFrom_Term2InvoiceLineID", ret) Then Return ret
-      Return XperiosLanguage.GetLanguageString("Term2InvoiceLineID", "Term 2 Invoice Line ID")
-    End Get
-  End Property
-
-  Public ReadOnly Property TransferedFrom_Term2InvoiceLineID_Visible As Boolean
-    Get
-      Select Case UserCodeCheckVisibility("TransferedFrom_Term2InvoiceLineID")
-        Case Core.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-        Case Core.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-        Case Else
-          If ViewMode = Data.Core.TortenixCRUDViewEnum.Insert Then
-            If TransferedFrom_Term2InvoiceLineID Is Nothing Then Return False Else Return True
-          Else
-            Return True
-          End If
-      End Select
-      Return False
-    End Get
-  End Property
 
 #End Region
 
 
 #Region "TransferedFrom_Term3InvoiceLineID"
-  <VSEditor("tblHire", "Term3InvoiceLineID")> Public ReadOnly Property TransferedFrom_Term3InvoiceLineID As Guid?
-    Get
 
-      If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
 
-      Dim aLK As LKHireViewModel = Me.TransferedFrom_HireLK
-      If aLK Is Nothing Then Return Nothing
-      Return aLK.Term3InvoiceLineID
-
-    End Get
-  End Property
-
-  Public ReadOnly Property TransferedFrom_Term3InvoiceLineID_Label As String
-    Get
-      Dim ret As String = ""
-      If UserGetLabelDsc("TransferedFrom_Term3InvoiceLineID", ret) Then Return ret
-      Return XperiosLanguage.GetLanguageString("Term3InvoiceLineID", "Term 3 Invoice Line ID")
-    End Get
-  End Property
-
-  Public ReadOnly Property TransferedFrom_Term3InvoiceLineID_Visible As Boolean
-    Get
-      Select Case UserCodeCheckVisibility("TransferedFrom_Term3InvoiceLineID")
-        Case Core.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-        Case Core.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-        Case Else
-          If ViewMode = Data.Core.TortenixCRUDViewEnum.Insert Then
-            If TransferedFrom_Term3InvoiceLineID Is Nothing Then Return False Else Return True
-          Else
-            Return True
-          End If
-      End Select
-      Return False
-    End Get
-  End Property
 
 #End Region
 

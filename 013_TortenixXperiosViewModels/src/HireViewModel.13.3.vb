@@ -1,150 +1,22 @@
 Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class HireViewModel
-	Inherits PupilActivityViewModel
 
 
-	Public ReadOnly Property Booker_Mobile1_Visible As Boolean
-		Get
-			' A user override decides first. HideInViewMode hides the field only in view-only mode
-			' and only when it is empty. Any unrecognised setting hides it.
-			Select Case UserCodeCheckVisibility("Booker_Mobile1")
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.InvisibleAlways : Return False
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.VisibleAlways : Return True
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.HideInViewMode
-					If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.ViewOnlyMode Then
-						' In Visual Basic, = "" is also true for Nothing, so a booker with no
-						' lookup loaded is hidden too.
-						If Booker_Mobile1 = "" Then
-							Return False
-						Else
-							Return True
-						End If
-					Else
-						Return True
-					End If
-
-				Case Else : Return False
-			End Select
-		End Get
-	End Property
-
-	<Core.VSEditor("tblContact", "LandLine1", MaxLength:=20)>
-	Public ReadOnly Property Booker_LandLine1 As String
-		Get
-			' Design mode returns placeholders before any lookup is touched, so the designer needs
-			' no data.
-			If Core.ViewModels.Bootstrapper.IsDesignMode Then Return "(LandLine1 Value)"
-			Return Booker_BookerLK?.LandLine1
-		End Get
-	End Property
-
-	Public ReadOnly Property Booker_LandLine1_Label As String
-		Get
-			Dim str As String = ""
-			' A user label wins. Otherwise the language string for the key is used, with the
-			' English text as its fallback.
-			If Not UserGetLabelDsc("Booker_LandLine1", str) Then Return XperiosLanguage.GetLanguageString("LandLine1", "Land Line 1")
-			Return str
-		End Get
-	End Property
 
 
-	Public ReadOnly Property Booker_LandLine1_Visible As Boolean
-		Get
-			Select Case UserCodeCheckVisibility("Booker_LandLine1")
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.InvisibleAlways : Return False
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.VisibleAlways : Return True
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.HideInViewMode
-					If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.ViewOnlyMode Then
-						If Booker_LandLine1 = "" Then
-							Return False
-						Else
-							Return True
-						End If
-					Else
-						Return True
-					End If
-
-				Case Else : Return False
-			End Select
-		End Get
-	End Property
 
 
-	<Core.VSEditor("tblContact", "ZendevioContactID")>
-	Public ReadOnly Property Booker_ZendevioContactID As Guid?
-		Get
-			If Core.ViewModels.Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-			Return Booker_BookerLK?.ZendevioContactID
-		End Get
-	End Property
-
-	Public ReadOnly Property Booker_ZendevioContactID_Label As String
-		Get
-			Dim str As String = ""
-			If Not UserGetLabelDsc("Booker_ZendevioContactID", str) Then Return XperiosLanguage.GetLanguageString("ZendevioContactID", "Zendevio Contact ID")
-			Return str
-		End Get
-	End Property
 
 
-	Public ReadOnly Property Booker_ZendevioContactID_Visible As Boolean
-		Get
-			Select Case UserCodeCheckVisibility("Booker_ZendevioContactID")
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.InvisibleAlways : Return False
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.VisibleAlways : Return True
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.HideInViewMode
-					If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.ViewOnlyMode Then
-						' A Guid? cannot be compared with "", so emptiness here means having no
-						' value.
-						If Booker_ZendevioContactID Is Nothing Then
-							Return False
-						Else
-							Return True
-						End If
-					Else
-						Return True
-					End If
-
-				Case Else : Return False
-			End Select
-		End Get
-	End Property
 
 
-	<Core.VSEditor("tblContact", "BlockAllCommunication")>
-	Public ReadOnly Property Booker_BlockAllCommunication As Boolean
-		Get
-			If Core.ViewModels.Bootstrapper.IsDesignMode Then Return False
-			Return Booker_BookerLK?.BlockAllCommunication
-		End Get
-	End Property
-
-	Public ReadOnly Property Booker_BlockAllCommunication_Label As String
-		Get
-			Dim str As String = ""
-			If Not UserGetLabelDsc("Booker_BlockAllCommunication", str) Then Return XperiosLanguage.GetLanguageString("BlockAllCommunication", "Block All Communication")
-			Return str
-		End Get
-	End Property
 
 
-	Public ReadOnly Property Booker_BlockAllCommunication_Visible As Boolean
-		Get
-			Select Case UserCodeCheckVisibility("Booker_BlockAllCommunication")
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.InvisibleAlways : Return False
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.VisibleAlways : Return True
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.HideInViewMode
-					' A Boolean is never empty, so HideInViewMode leaves this field visible in
-					' every view mode.
-					Select Case ViewMode
-						Case Else : Return True
-					End Select
-				Case Else : Return False
-			End Select
-		End Get
-	End Property
+
+
+
+
 
 
 	<Core.VSEditor("tblBooker", "Archive")>
@@ -155,28 +27,8 @@ Partial Public Class HireViewModel
 		End Get
 	End Property
 
-	Public ReadOnly Property Booker_Archive_Label As String
-		Get
-			Dim str As String = ""
-			If Not UserGetLabelDsc("Booker_Archive", str) Then Return XperiosLanguage.GetLanguageString("Archive", "Archive")
-			Return str
-		End Get
-	End Property
 
 
-	Public ReadOnly Property Booker_Archive_Visible As Boolean
-		Get
-			Select Case UserCodeCheckVisibility("Booker_Archive")
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.InvisibleAlways : Return False
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.VisibleAlways : Return True
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.HideInViewMode
-					Select Case ViewMode
-						Case Else : Return True
-					End Select
-				Case Else : Return False
-			End Select
-		End Get
-	End Property
 
 	Private m_Bursary1_BursaryLK As LKBursaryViewModel
 	Public Property Bursary1_BursaryLK As LKBursaryViewModel
@@ -240,47 +92,9 @@ Partial Public Class HireViewModel
 		End Get
 	End Property
 
-	<Core.VSEditor("tblBursary", "BursaryDsc", MaxLength:=50)>
-	Public ReadOnly Property Bursary1_BursaryDsc As String
-		Get
-			' The placeholder is returned before Bursary1_BursaryLK is read, so design mode never
-			' runs the lookup search.
-			If Core.ViewModels.Bootstrapper.IsDesignMode Then Return "(BursaryDsc Value)"
-			Return Bursary1_BursaryLK?.BursaryDsc
-		End Get
-	End Property
-
-	Public ReadOnly Property Bursary1_BursaryDsc_Label As String
-		Get
-			Dim str As String = ""
-			' Bursary1 and Bursary2 share the key "BursaryDsc", so both get the same default label
-			' unless a user label tells them apart.
-			If Not UserGetLabelDsc("Bursary1_BursaryDsc", str) Then Return XperiosLanguage.GetLanguageString("BursaryDsc", "Bursary")
-			Return str
-		End Get
-	End Property
 
 
-	Public ReadOnly Property Bursary1_BursaryDsc_Visible As Boolean
-		Get
-			Select Case UserCodeCheckVisibility("Bursary1_BursaryDsc")
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.InvisibleAlways : Return False
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.VisibleAlways : Return True
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.HideInViewMode
-					If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.ViewOnlyMode Then
-						If Bursary1_BursaryDsc = "" Then
-							Return False
-						Else
-							Return True
-						End If
-					Else
-						Return True
-					End If
 
-				Case Else : Return False
-			End Select
-		End Get
-	End Property
 
 
 	<Core.VSEditor("tblBursary", "Archive")>
@@ -291,28 +105,8 @@ Partial Public Class HireViewModel
 		End Get
 	End Property
 
-	Public ReadOnly Property Bursary1_Archive_Label As String
-		Get
-			Dim str As String = ""
-			If Not UserGetLabelDsc("Bursary1_Archive", str) Then Return XperiosLanguage.GetLanguageString("Archive", "Archive")
-			Return str
-		End Get
-	End Property
 
 
-	Public ReadOnly Property Bursary1_Archive_Visible As Boolean
-		Get
-			Select Case UserCodeCheckVisibility("Bursary1_Archive")
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.InvisibleAlways : Return False
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.VisibleAlways : Return True
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.HideInViewMode
-					Select Case ViewMode
-						Case Else : Return True
-					End Select
-				Case Else : Return False
-			End Select
-		End Get
-	End Property
 
 	Private m_Bursary2_BursaryLK As LKBursaryViewModel
 	Public Property Bursary2_BursaryLK As LKBursaryViewModel
@@ -370,43 +164,9 @@ Partial Public Class HireViewModel
 		End Get
 	End Property
 
-	<Core.VSEditor("tblBursary", "BursaryDsc", MaxLength:=50)>
-	Public ReadOnly Property Bursary2_BursaryDsc As String
-		Get
-			If Core.ViewModels.Bootstrapper.IsDesignMode Then Return "(BursaryDsc Value)"
-			Return Bursary2_BursaryLK?.BursaryDsc
-		End Get
-	End Property
-
-	Public ReadOnly Property Bursary2_BursaryDsc_Label As String
-		Get
-			Dim str As String = ""
-			If Not UserGetLabelDsc("Bursary2_BursaryDsc", str) Then Return XperiosLanguage.GetLanguageString("BursaryDsc", "Bursary")
-			Return str
-		End Get
-	End Property
 
 
-	Public ReadOnly Property Bursary2_BursaryDsc_Visible As Boolean
-		Get
-			Select Case UserCodeCheckVisibility("Bursary2_BursaryDsc")
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.InvisibleAlways : Return False
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.VisibleAlways : Return True
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.HideInViewMode
-					If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.ViewOnlyMode Then
-						If Bursary2_BursaryDsc = "" Then
-							Return False
-						Else
-							Return True
-						End If
-					Else
-						Return True
-					End If
 
-				Case Else : Return False
-			End Select
-		End Get
-	End Property
 
 
 	<Core.VSEditor("tblBursary", "Archive")>
@@ -417,28 +177,8 @@ Partial Public Class HireViewModel
 		End Get
 	End Property
 
-	Public ReadOnly Property Bursary2_Archive_Label As String
-		Get
-			Dim str As String = ""
-			If Not UserGetLabelDsc("Bursary2_Archive", str) Then Return XperiosLanguage.GetLanguageString("Archive", "Archive")
-			Return str
-		End Get
-	End Property
 
 
-	Public ReadOnly Property Bursary2_Archive_Visible As Boolean
-		Get
-			Select Case UserCodeCheckVisibility("Bursary2_Archive")
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.InvisibleAlways : Return False
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.VisibleAlways : Return True
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.HideInViewMode
-					Select Case ViewMode
-						Case Else : Return True
-					End Select
-				Case Else : Return False
-			End Select
-		End Get
-	End Property
 
 
 	Private m_Debtor_DebtorLK As LKDebtorViewModel
@@ -486,56 +226,11 @@ Partial Public Class HireViewModel
 		End Get
 	End Property
 
-	<Core.VSEditor("tblDebtor", "AccountNo", MaxLength:=30)>
-	Public ReadOnly Property Debtor_AccountNo As String
-		Get
-			If Core.ViewModels.Bootstrapper.IsDesignMode Then Return "(AccountNo Value)"
-			Return Debtor_DebtorLK?.AccountNo
-		End Get
-	End Property
-
-	Public ReadOnly Property Debtor_AccountNo_Label As String
-		Get
-			Dim str As String = ""
-			If Not UserGetLabelDsc("Debtor_AccountNo", str) Then Return XperiosLanguage.GetLanguageString("AccountNo", "Account No")
-			Return str
-		End Get
-	End Property
 
 
-	Public ReadOnly Property Debtor_AccountNo_Visible As Boolean
-		Get
-			Select Case UserCodeCheckVisibility("Debtor_AccountNo")
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.InvisibleAlways : Return False
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.VisibleAlways : Return True
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.HideInViewMode
-					If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.ViewOnlyMode Then
-						' The account number is read through the debtor lookup. Until that has
-						' loaded it is Nothing, which counts as empty here, so in view-only mode
-						' the field stays hidden.
-						If Debtor_AccountNo = "" Then
-							Return False
-						Else
-							Return True
-						End If
-					Else
-						Return True
-					End If
-
-				Case Else : Return False
-			End Select
-		End Get
-	End Property
 
 
-	<Core.VSEditor("tblDebtor", "DebtorStatus", MaxLength:=1)>
-	Public ReadOnly Property Debtor_DebtorStatus As String
-		Get
-			' "C" lets the designer preview the Closed text.
-			If Core.ViewModels.Bootstrapper.IsDesignMode Then Return "C"
-			Return Debtor_DebtorLK?.DebtorStatus
-		End Get
-	End Property
+
 
 	Public ReadOnly Property Debtor_DebtorStatus_Formatted As String
 		Get

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Models
 Imports HtmlAgilityPack
 
 Partial Public Class HireViewModel
-    Inherits PupilActivityViewModel
 
 #Region "Term 2 Invoice Line"
 

@@ -1,6 +1,5 @@
 Imports Tortenix.Xperios.Core
 Partial Public Class HireViewModel
-    Inherits PupilActivityViewModel
 #Region "Followup Possible 20240516"
 
 
@@ -434,269 +433,35 @@ Partial Public Class HireViewModel
         End Get
     End Property
 
-    Public ReadOnly Property ProgressedFrom_LeaveRequestNotificationDate_Visible As Boolean
-        Get
-            Select Case Me.UserCodeCheckVisibility("ProgressedFrom_LeaveRequestNotificationDate")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Insert Then
-                        If Not Me.ProgressedFrom_LeaveRequestNotificationDate.HasValue Then
-                            Return False
-                        Else : Return True
-                        End If
-                    Else : Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
 #End Region
 
 #Region "Hire Values LeaveRequestDate"
-    <VSEditor("tblHire", "LeaveRequestDate")>
-    Public ReadOnly Property ProgressedFrom_LeaveRequestDate As DateTime?
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return CDate("01-Jan-2000")
-            Else
-                Return Me.ProgressedFrom_HireLK?.LeaveRequestDate
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property ProgressedFrom_LeaveRequestDate_Formatted As String
-        Get
-            Dim lText As String = ""
-            If Not Me.UserGetFormattedValue("ProgressedFrom_LeaveRequestDate", lText) Then
-                If Me.ProgressedFrom_LeaveRequestDate.HasValue Then
-                    ' The same format applies as for the notification date: 15 Mar 2021 shows as
-                    ' "15-Mar-21" under an English UI culture, and a missing date leaves "".
-                    lText = String.Format(Threading.Thread.CurrentThread.CurrentUICulture, "{0:dd-MMM-yy}", Me.ProgressedFrom_LeaveRequestDate)
-                End If
-            End If
-            Return lText
-        End Get
-    End Property
 
-    Public ReadOnly Property ProgressedFrom_LeaveRequestDate_Label As String
-        Get
-            Dim lLabel As String = ""
-            If Not Me.UserGetLabelDsc("ProgressedFrom_LeaveRequestDate", lLabel) Then
-                lLabel = XperiosLanguage.GetLanguageString("LeaveRequestDate", "Leave Request Date")
-            End If
-            Return lLabel
-        End Get
-    End Property
 
-    Public ReadOnly Property ProgressedFrom_LeaveRequestDate_Visible As Boolean
-        Get
-            Select Case Me.UserCodeCheckVisibility("ProgressedFrom_LeaveRequestDate")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Insert Then
-                        If Not Me.ProgressedFrom_LeaveRequestDate.HasValue Then
-                            Return False
-                        Else : Return True
-                        End If
-                    Else : Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
 #End Region
 
 #Region "Hire Values LeaveRequestInfo"
-    <VSEditor("tblHire", "LeaveRequestInfo", MaxLength:=1000)>
-    Public ReadOnly Property ProgressedFrom_LeaveRequestInfo As String
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return "(LeaveRequestInfo Value)"
-            Else
-                Return Me.ProgressedFrom_HireLK?.LeaveRequestInfo
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property ProgressedFrom_LeaveRequestInfo_Label As String
-        Get
-            Dim lLabel As String = ""
-            If Not Me.UserGetLabelDsc("ProgressedFrom_LeaveRequestInfo", lLabel) Then
-                lLabel = XperiosLanguage.GetLanguageString("LeaveRequestInfo", "Leave Request Info")
-            End If
-            Return lLabel
-        End Get
-    End Property
 
-    Public ReadOnly Property ProgressedFrom_LeaveRequestInfo_Visible As Boolean
-        Get
-            Select Case Me.UserCodeCheckVisibility("ProgressedFrom_LeaveRequestInfo")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Insert Then
-                        ' A Nothing LeaveRequestInfo, including the case with no earlier hire,
-                        ' equals "" here and hides the field in Insert mode.
-                        If ProgressedFrom_LeaveRequestInfo = "" Then
-                            Return False
-                        Else : Return True
-                        End If
-                    Else : Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
 #End Region
 
 #Region "Hire Values LeaveReasonInfo"
-    <VSEditor("tblHire", "LeaveReasonInfo", MaxLength:=1000)>
-    Public ReadOnly Property ProgressedFrom_LeaveReasonInfo As String
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return "(LeaveReasonInfo Value)"
-            Else
-                Return Me.ProgressedFrom_HireLK?.LeaveReasonInfo
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property ProgressedFrom_LeaveReasonInfo_Label As String
-        Get
-            Dim lLabel As String = ""
-            If Not Me.UserGetLabelDsc("ProgressedFrom_LeaveReasonInfo", lLabel) Then
-                lLabel = XperiosLanguage.GetLanguageString("LeaveReasonInfo", "Leave Reason Info")
-            End If
-            Return lLabel
-        End Get
-    End Property
 
-    Public ReadOnly Property ProgressedFrom_LeaveReasonInfo_Visible As Boolean
-        Get
-            Select Case Me.UserCodeCheckVisibility("ProgressedFrom_LeaveReasonInfo")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Insert Then
-                        ' The same rule applies: Nothing and "" are equal in VB, so both hide the
-                        ' field in Insert mode.
-                        If ProgressedFrom_LeaveReasonInfo = "" Then
-                            Return False
-                        Else : Return True
-                        End If
-                    Else : Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
 #End Region
 
 #Region "Hire Values ActivityRate"
-    <VSEditor("tblHire", "ActivityRate")>
-    Public ReadOnly Property ProgressedFrom_ActivityRate As Guid?
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Else
-                Return Me.ProgressedFrom_HireLK?.ActivityRate
-            End If
-        End Get
-    End Property
-    Public ReadOnly Property ProgressedFrom_ActivityRate_Label As String
-        Get
-            Dim lLabel As String = ""
-            If Not Me.UserGetLabelDsc("ProgressedFrom_ActivityRate", lLabel) Then
-                lLabel = XperiosLanguage.GetLanguageString("ActivityRate", "Activity Rate")
-            End If
-            Return lLabel
-        End Get
-    End Property
 
-    Public ReadOnly Property ProgressedFrom_ActivityRate_Visible As Boolean
-        Get
-            Select Case Me.UserCodeCheckVisibility("ProgressedFrom_ActivityRate")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Insert Then
-                        If Not Me.ProgressedFrom_ActivityRate.HasValue Then
-                            Return False
-                        Else : Return True
-                        End If
-                    Else : Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
 #End Region
 
 #Region "Hire Values VATCode"
-    <VSEditor("tblHire", "VATCode")>
-    Public ReadOnly Property ProgressedFrom_VATCode As Guid?
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Else
-                Return Me.ProgressedFrom_HireLK?.VATCode
-            End If
-        End Get
-    End Property
-    Public ReadOnly Property ProgressedFrom_VATCode_Label As String
-        Get
-            Dim lLabel As String = ""
-            If Not Me.UserGetLabelDsc("ProgressedFrom_VATCode", lLabel) Then
-                ' The fallback label is the bare identifier "VATCode" with no space, so a spaced
-                ' label needs a language entry or a user override.
-                lLabel = XperiosLanguage.GetLanguageString("VATCode", "VATCode")
-            End If
-            Return lLabel
-        End Get
-    End Property
 
-    Public ReadOnly Property ProgressedFrom_VATCode_Visible As Boolean
-        Get
-            Select Case Me.UserCodeCheckVisibility("ProgressedFrom_VATCode")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Insert Then
-                        If Not Me.ProgressedFrom_VATCode.HasValue Then
-                            Return False
-                        Else : Return True
-                        End If
-                    Else : Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
 #End Region
 
@@ -827,46 +592,7 @@ Partial Public Class HireViewModel
 #End Region
 
 #Region "Hire Values Remission"
-    <VSEditor("tblHire", "Remission")>
-    Public ReadOnly Property ProgressedFrom_Remission As Guid?
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Else
-                Return Me.ProgressedFrom_HireLK?.Remission
-            End If
-        End Get
-    End Property
-    Public ReadOnly Property ProgressedFrom_Remission_Label As String
-        Get
-            Dim lLabel As String = ""
-            If Not Me.UserGetLabelDsc("ProgressedFrom_Remission", lLabel) Then
-                lLabel = XperiosLanguage.GetLanguageString("Remission", "Remission")
-            End If
-            Return lLabel
-        End Get
-    End Property
 
-    Public ReadOnly Property ProgressedFrom_Remission_Visible As Boolean
-        Get
-            Select Case Me.UserCodeCheckVisibility("ProgressedFrom_Remission")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Insert Then
-                        If Not Me.ProgressedFrom_Remission.HasValue Then
-                            Return False
-                        Else : Return True
-                        End If
-                    Else : Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
 #End Region
 

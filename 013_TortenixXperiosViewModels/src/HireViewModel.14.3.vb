@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Shared.ViewModels
 
 
 Partial Public Class HireViewModel
-    Inherits PupilActivityViewModel
 
 
     ''' <summary>

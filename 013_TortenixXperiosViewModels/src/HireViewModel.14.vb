@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public Class HireViewModel
-    Inherits PupilActivityViewModel
 
     ''' <summary>
     ''' Visibility of one source-type option. It has no value getter and uses the user setting

@@ -8,7 +8,6 @@ Imports Tortenix.Xperios.Shared.DataProxy
 Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class HireViewModel
-	Inherits PupilActivityViewModel
 
 #Region "DATA SOURCES"
 

@@ -1,7 +1,6 @@
 Option Explicit On
 Imports Tortenix.Xperios.Core
 Partial Public Class HireViewModel
-    Inherits PupilActivityViewModel
 
 
 #Region "Term3InvoiceLineID_DBTableColumnProperties"

@@ -7,7 +7,6 @@ Imports System.ComponentModel
 
 
 Partial Public Class HireViewModel
-    Inherits PupilActivityViewModel
 
     Public ReadOnly Property Debtor_Town_Visible As Boolean
         Get
@@ -236,39 +235,7 @@ Partial Public Class HireViewModel
         End Set
     End Property
 
-    Public ReadOnly Property Debtor_FinanceEmail_Label As String
-        Get
-            Dim lblText = ""
 
-            If Me.UserGetLabelDsc("Debtor_FinanceEmail", lblText) = False Then
-                lblText = XperiosLanguage.GetLanguageString("FinanceEmail", "Finance Email")
-            End If
-
-            Return lblText
-        End Get
-    End Property
-
-    Public ReadOnly Property Debtor_FinanceEmail_Visible As Boolean
-        Get
-            Select Case Me.UserCodeCheckVisibility("Debtor_FinanceEmail")
-                Case CheckVisibilityEnum.False : Return False
-                Case CheckVisibilityEnum.True : Return True
-                Case CheckVisibilityEnum.Calculate
-                    Select Case Me.ViewMode
-                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
-                            If Me.Debtor_FinanceEmail = "" Then
-                                Return False
-                            End If
-
-                            Return True
-                        Case Else : Return True
-                    End Select
-
-            End Select
-
-            Return False
-        End Get
-    End Property
 
     <VSEditor("tblContact", "Mobile1", MaxLength:=20)>
     Public Property Debtor_Mobile1 As String
@@ -292,39 +259,7 @@ Partial Public Class HireViewModel
         End Set
     End Property
 
-    Public ReadOnly Property Debtor_Mobile1_Label As String
-        Get
-            Dim lblText = ""
 
-            If Me.UserGetLabelDsc("Debtor_Mobile1", lblText) = False Then
-                lblText = XperiosLanguage.GetLanguageString("Mobile1", "Mobile 1")
-            End If
-
-            Return lblText
-        End Get
-    End Property
-
-    Public ReadOnly Property Debtor_Mobile1_Visible As Boolean
-        Get
-            Select Case Me.UserCodeCheckVisibility("Debtor_Mobile1")
-                Case CheckVisibilityEnum.False : Return False
-                Case CheckVisibilityEnum.True : Return True
-                Case CheckVisibilityEnum.Calculate
-                    Select Case Me.ViewMode
-                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
-                            If Me.Debtor_Mobile1 = "" Then
-                                Return False
-                            End If
-
-                            Return True
-                        Case Else : Return True
-                    End Select
-
-            End Select
-
-            Return False
-        End Get
-    End Property
 
     <VSEditor("tblContact", "LandLine1", MaxLength:=20)>
     Public Property Debtor_LandLine1 As String
@@ -348,39 +283,7 @@ Partial Public Class HireViewModel
         End Set
     End Property
 
-    Public ReadOnly Property Debtor_LandLine1_Label As String
-        Get
-            Dim lblText = ""
 
-            If Me.UserGetLabelDsc("Debtor_LandLine1", lblText) = False Then
-                lblText = XperiosLanguage.GetLanguageString("LandLine1", "Land Line 1")
-            End If
-
-            Return lblText
-        End Get
-    End Property
-
-    Public ReadOnly Property Debtor_LandLine1_Visible As Boolean
-        Get
-            Select Case Me.UserCodeCheckVisibility("Debtor_LandLine1")
-                Case CheckVisibilityEnum.False : Return False
-                Case CheckVisibilityEnum.True : Return True
-                Case CheckVisibilityEnum.Calculate
-                    Select Case Me.ViewMode
-                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
-                            If Me.Debtor_LandLine1 = "" Then
-                                Return False
-                            End If
-
-                            Return True
-                        Case Else : Return True
-                    End Select
-
-            End Select
-
-            Return False
-        End Get
-    End Property
 
     <VSEditor("tblContact", "ZendevioContactID")>
     Public Property Debtor_ZendevioContactID As Guid?
@@ -404,42 +307,7 @@ Partial Public Class HireViewModel
         End Set
     End Property
 
-    Public ReadOnly Property Debtor_ZendevioContactID_Label As String
-        Get
-            Dim lblText = ""
 
-            If Me.UserGetLabelDsc("Debtor_ZendevioContactID", lblText) = False Then
-                lblText = XperiosLanguage.GetLanguageString("ZendevioContactID", "Zendevio Contact ID")
-            End If
-
-            Return lblText
-        End Get
-    End Property
-
-    Public ReadOnly Property Debtor_ZendevioContactID_Visible As Boolean
-        Get
-            Select Case Me.UserCodeCheckVisibility("Debtor_ZendevioContactID")
-                Case CheckVisibilityEnum.False : Return False
-                Case CheckVisibilityEnum.True : Return True
-                Case CheckVisibilityEnum.Calculate
-                    Select Case Me.ViewMode
-                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
-                            ' A Guid? has no empty string to test, so in view mode Nothing is what
-                            ' hides the field. This also covers the case where no debtor is
-                            ' loaded.
-                            If Me.Debtor_ZendevioContactID Is Nothing Then
-                                Return False
-                            End If
-
-                            Return True
-                        Case Else : Return True
-                    End Select
-
-            End Select
-
-            Return False
-        End Get
-    End Property
 
     <VSEditor("tblContact", "BlockAllCommunication")>
     Public Property Debtor_BlockAllCommunication As Boolean
@@ -466,37 +334,7 @@ Partial Public Class HireViewModel
         End Set
     End Property
 
-    Public ReadOnly Property Debtor_BlockAllCommunication_Label As String
-        Get
-            Dim lblText = ""
 
-            If Me.UserGetLabelDsc("Debtor_BlockAllCommunication", lblText) = False Then
-                lblText = XperiosLanguage.GetLanguageString("BlockAllCommunication", "Block All Communication")
-            End If
-
-            Return lblText
-        End Get
-    End Property
-
-    Public ReadOnly Property Debtor_BlockAllCommunication_Visible As Boolean
-        Get
-            Select Case Me.UserCodeCheckVisibility("Debtor_BlockAllCommunication")
-                Case CheckVisibilityEnum.False : Return False
-                Case CheckVisibilityEnum.True : Return True
-                Case CheckVisibilityEnum.Calculate
-                    Select Case Me.ViewMode
-                        ' Both branches return True, so under Calculate a Boolean field is shown
-                        ' in every mode, and a value of False is not treated as empty.
-                        Case TortenixCoreEnums.ViewModeEnum.SearchMode : Return True
-                        Case Else
-                            Return True
-                    End Select
-
-            End Select
-
-            Return False
-        End Get
-    End Property
 
     <VSEditor("tblDebtor", "Archive")>
     Public Property Debtor_Archive As Boolean
@@ -522,53 +360,8 @@ Partial Public Class HireViewModel
         End Set
     End Property
 
-    Public ReadOnly Property Debtor_Archive_Label As String
-        Get
-            Dim lblText = ""
 
-            If Me.UserGetLabelDsc("Debtor_Archive", lblText) = False Then
-                lblText = XperiosLanguage.GetLanguageString("Archive", "Archive")
-            End If
 
-            Return lblText
-        End Get
-    End Property
-
-    Public ReadOnly Property Debtor_Archive_Visible As Boolean
-        Get
-            Select Case Me.UserCodeCheckVisibility("Debtor_Archive")
-                Case CheckVisibilityEnum.False : Return False
-                Case CheckVisibilityEnum.True : Return True
-                Case CheckVisibilityEnum.Calculate
-                    Select Case Me.ViewMode
-                        ' Both branches return True, so under Calculate the Archive flag is shown
-                        ' in every mode, whether it is set or not.
-                        Case TortenixCoreEnums.ViewModeEnum.SearchMode : Return True
-                        Case Else
-                            Return True
-                    End Select
-
-            End Select
-
-            Return False
-        End Get
-    End Property
-
-    ''' <summary>
-    ''' This method ensures that the LK is loaded.
-    ''' It ensures that it only loads when needed and keeps it thread safe.
-    ''' </summary>
-    Public Async Function EnsureTerm1InvoiceLineID_DLInvoiceLineLKLoadedAsync() As Task
-        ' Term1InvoiceLineID is the key to ensure, and each loaded item is matched on its ID. No
-        ' pre-load step is used, so only LoadTerm1InvoiceLineID_DLInvoiceLineLKAsync fetches the
-        ' line.
-        Await Me.EnsureLookupLoadedAsync(Of Guid?)(
-            EnsureValueChooser:=Function() Term1InvoiceLineID,
-            FindViewModelPredicate:=Function(x) DirectCast(x, LKDLInvoiceLineViewModel).ID,
-            PreLoadLookup:=Nothing,
-            LoadLookup:=Function() LoadTerm1InvoiceLineID_DLInvoiceLineLKAsync()
-        )
-    End Function
 
     ''' <summary>
     ''' This backing field caches the invoice line lookup for Term1InvoiceLineID. The getter reuses
@@ -638,337 +431,26 @@ Partial Public Class HireViewModel
         End Get
     End Property
 
-    <VSEditor("tblDLInvoiceLine", "TransID")>
-    Public ReadOnly Property Term1InvoiceLineID_TransID As Guid
-        Get
-            ' In design mode a fixed placeholder is returned so the designer never reads the
-            ' lookup.
-            If Bootstrapper.IsDesignMode = True Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Dim lvm = Term1InvoiceLineID_DLInvoiceLineLK
-            If lvm Is Nothing Then
-                ' Nothing converts to Guid.Empty here, so an invoice line that has not loaded yet
-                ' cannot be told apart from one whose TransID is empty.
-                Return Nothing
-            End If
-            Return lvm.TransID
-        End Get
-    End Property
 
-    Public ReadOnly Property Term1InvoiceLineID_TransID_Label As String
-        Get
-            Dim lblText = ""
-            ' A label supplied by user code wins, and the language string is used only when none
-            ' is supplied.
-            If Me.UserGetLabelDsc("Term1InvoiceLineID_TransID", lblText) = False Then
-                lblText = XperiosLanguage.GetLanguageString("TransID", "Trans ID")
-            End If
-            Return lblText
-        End Get
-    End Property
 
-    Public ReadOnly Property Term1InvoiceLineID_TransID_Visible As Boolean
-        Get
-            Select Case Me.UserCodeCheckVisibility("Term1InvoiceLineID_TransID")
-                Case CheckVisibilityEnum.False : Return False
-                Case CheckVisibilityEnum.True : Return True
-                Case CheckVisibilityEnum.Calculate
-                    Select Case Me.ViewMode
-                        ' Both branches return True, so under Calculate TransID is shown in every
-                        ' mode, even when it is Guid.Empty.
-                        Case TortenixCoreEnums.ViewModeEnum.SearchMode : Return True
-                        Case Else
-                            Return True
-                    End Select
 
-            End Select
 
-            Return False
-        End Get
-    End Property
 
-    <VSEditor("tblDLInvoiceLine", "TransLineNo")>
-    Public ReadOnly Property Term1InvoiceLineID_TransLineNo As Int32
-        Get
-            ' In design mode a fixed placeholder is returned so the designer never reads the
-            ' lookup.
-            If Bootstrapper.IsDesignMode = True Then Return Int32.Parse("1")
-            Dim lvm = Term1InvoiceLineID_DLInvoiceLineLK
-            If lvm Is Nothing Then
-                ' Nothing converts to 0 here, so an invoice line that has not loaded yet reads the
-                ' same as line number 0.
-                Return Nothing
-            End If
-            Return lvm.TransLineNo
-        End Get
-    End Property
 
-    Public ReadOnly Property Term1InvoiceLineID_TransLineNo_Label As String
-        Get
-            Dim lblText = ""
-            If Me.UserGetLabelDsc("Term1InvoiceLineID_TransLineNo", lblText) = False Then
-                lblText = XperiosLanguage.GetLanguageString("TransLineNo", "Trans Line No")
-            End If
-            Return lblText
-        End Get
-    End Property
 
-    Public ReadOnly Property Term1InvoiceLineID_TransLineNo_Visible As Boolean
-        Get
-            Select Case Me.UserCodeCheckVisibility("Term1InvoiceLineID_TransLineNo")
-                Case CheckVisibilityEnum.False : Return False
-                Case CheckVisibilityEnum.True : Return True
-                Case CheckVisibilityEnum.Calculate
-                    Select Case Me.ViewMode
-                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
-                            ' For an Int32, = Nothing means = 0. In view mode, line number 0 is
-                            ' hidden, and so is a line that has not loaded yet.
-                            If Me.Term1InvoiceLineID_TransLineNo = Nothing Then
-                                Return False
-                            End If
 
-                            Return True
-                        Case Else : Return True
-                    End Select
 
-            End Select
 
-            Return False
-        End Get
-    End Property
 
-    <VSEditor("tblDLInvoiceLine", "VATCode")>
-    Public ReadOnly Property Term1InvoiceLineID_VATCode As Guid
-        Get
-            If Bootstrapper.IsDesignMode = True Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Dim lvm = Term1InvoiceLineID_DLInvoiceLineLK
-            If lvm Is Nothing Then
-                Return Nothing
-            End If
-            Return lvm.VATCode
-        End Get
-    End Property
 
-    Public ReadOnly Property Term1InvoiceLineID_VATCode_Label As String
-        Get
-            Dim lblText = ""
-            If Me.UserGetLabelDsc("Term1InvoiceLineID_VATCode", lblText) = False Then
-                lblText = XperiosLanguage.GetLanguageString("VATCode", "VATCode")
-            End If
-            Return lblText
-        End Get
-    End Property
 
-    Public ReadOnly Property Term1InvoiceLineID_VATCode_Visible As Boolean
-        Get
-            Select Case Me.UserCodeCheckVisibility("Term1InvoiceLineID_VATCode")
-                Case CheckVisibilityEnum.False : Return False
-                Case CheckVisibilityEnum.True : Return True
-                Case CheckVisibilityEnum.Calculate
-                    Select Case Me.ViewMode
-                        ' Both branches return True, so under Calculate VATCode is shown in every
-                        ' mode, even when it is Guid.Empty.
-                        Case TortenixCoreEnums.ViewModeEnum.SearchMode : Return True
-                        Case Else
-                            Return True
-                    End Select
 
-            End Select
 
-            Return False
-        End Get
-    End Property
 
-    <VSEditor("tblDLInvoiceLine", "VATRate")>
-    Public ReadOnly Property Term1InvoiceLineID_VATRate As Single
-        Get
-            If Bootstrapper.IsDesignMode = True Then Return Single.Parse("1")
-            Dim lvm = Term1InvoiceLineID_DLInvoiceLineLK
-            If lvm Is Nothing Then
-                ' Nothing converts to 0 here, so a rate that has not loaded yet reads the same as
-                ' a VAT rate of 0.
-                Return Nothing
-            End If
-            Return lvm.VATRate
-        End Get
-    End Property
 
-    Public ReadOnly Property Term1InvoiceLineID_VATRate_Formatted As String
-        Get
-            Dim formattedValue = ""
-            ' A formatted value supplied by user code takes precedence, and the default formatting
-            ' is used only when none is supplied.
-            If Me.UserGetFormattedValue("Term1InvoiceLineID_VATRate", formattedValue) = False Then
-                ' The "{0}" format gives the current culture's plain Single text, with no percent
-                ' sign. For example, 20 becomes "20".
-                formattedValue = String.Format("{0}", Me.Term1InvoiceLineID_VATRate)
-            End If
-            Return formattedValue
-        End Get
-    End Property
 
-    Public ReadOnly Property Term1InvoiceLineID_VATRate_Label As String
-        Get
-            Dim lblText = ""
-            If Me.UserGetLabelDsc("Term1InvoiceLineID_VATRate", lblText) = False Then
-                lblText = XperiosLanguage.GetLanguageString("VATRate", "VATRate")
-            End If
-            Return lblText
-        End Get
-    End Property
 
-    Public ReadOnly Property Term1InvoiceLineID_VATRate_Visible As Boolean
-        Get
-            Select Case Me.UserCodeCheckVisibility("Term1InvoiceLineID_VATRate")
-                Case CheckVisibilityEnum.False : Return False
-                Case CheckVisibilityEnum.True : Return True
-                Case CheckVisibilityEnum.Calculate
-                    Select Case Me.ViewMode
-                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
-                            ' This is a comparison with 0, so in view mode a genuine 0 rate is
-                            ' hidden just like a missing invoice line.
-                            If Me.Term1InvoiceLineID_VATRate = Nothing Then
-                                Return False
-                            End If
 
-                            Return True
-                        Case Else : Return True
-                    End Select
 
-            End Select
-
-            Return False
-        End Get
-    End Property
-
-    <VSEditor("tblDLInvoiceLine", "Cost")>
-    Public ReadOnly Property Term1InvoiceLineID_Cost As Decimal
-        Get
-            If Bootstrapper.IsDesignMode = True Then Return Decimal.Parse("1")
-            Dim lvm = Term1InvoiceLineID_DLInvoiceLineLK
-            If lvm Is Nothing Then
-                ' Nothing converts to 0D here, so a cost that has not loaded yet reads the same as
-                ' a zero cost.
-                Return Nothing
-            End If
-            Return lvm.Cost
-        End Get
-    End Property
-
-    Public ReadOnly Property Term1InvoiceLineID_Cost_Formatted As String
-        Get
-            Dim formattedValue = ""
-            If Me.UserGetFormattedValue("Term1InvoiceLineID_Cost", formattedValue) = False Then
-                ' The "c" format uses the current culture's currency. For example, 12.5 becomes
-                ' "£12.50" under en-GB, and a line that has not loaded yet shows as "£0.00".
-                formattedValue = String.Format("{0:c}", Me.Term1InvoiceLineID_Cost)
-            End If
-            Return formattedValue
-        End Get
-    End Property
-
-    Public ReadOnly Property Term1InvoiceLineID_Cost_Label As String
-        Get
-            Dim lblText = ""
-            If Me.UserGetLabelDsc("Term1InvoiceLineID_Cost", lblText) = False Then
-                lblText = XperiosLanguage.GetLanguageString("Cost", "Cost")
-            End If
-            Return lblText
-        End Get
-    End Property
-
-    Public ReadOnly Property Term1InvoiceLineID_Cost_Visible As Boolean
-        Get
-            Select Case Me.UserCodeCheckVisibility("Term1InvoiceLineID_Cost")
-                Case CheckVisibilityEnum.False : Return False
-                Case CheckVisibilityEnum.True : Return True
-                Case CheckVisibilityEnum.Calculate
-                    Select Case Me.ViewMode
-                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
-                            ' This is a comparison with 0D, so in view mode a zero cost is hidden
-                            ' just like a missing invoice line.
-                            If Me.Term1InvoiceLineID_Cost = Nothing Then
-                                Return False
-                            End If
-
-                            Return True
-                        Case Else : Return True
-                    End Select
-
-            End Select
-
-            Return False
-        End Get
-    End Property
-
-    <VSEditor("tblDLInvoiceLine", "Subsidy")>
-    Public ReadOnly Property Term1InvoiceLineID_Subsidy As Guid?
-        Get
-            If Bootstrapper.IsDesignMode = True Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Dim lvm = Term1InvoiceLineID_DLInvoiceLineLK
-            If lvm Is Nothing Then
-                Return Nothing
-            End If
-            Return lvm.Subsidy
-        End Get
-    End Property
-
-    Public ReadOnly Property Term1InvoiceLineID_Subsidy_Label As String
-        Get
-            Dim lblText = ""
-            If Me.UserGetLabelDsc("Term1InvoiceLineID_Subsidy", lblText) = False Then
-                lblText = XperiosLanguage.GetLanguageString("Subsidy", "Subsidy")
-            End If
-            Return lblText
-        End Get
-    End Property
-
-    Public ReadOnly Property Term1InvoiceLineID_Subsidy_Visible As Boolean
-        Get
-            Select Case Me.UserCodeCheckVisibility("Term1InvoiceLineID_Subsidy")
-                Case CheckVisibilityEnum.False : Return False
-                Case CheckVisibilityEnum.True : Return True
-                Case CheckVisibilityEnum.Calculate
-                    Select Case Me.ViewMode
-                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
-                            ' Subsidy is a Guid?, so in view mode it is hidden only when it is
-                            ' Nothing, which includes an invoice line that has not loaded yet.
-                            If Me.Term1InvoiceLineID_Subsidy Is Nothing Then
-                                Return False
-                            End If
-
-                            Return True
-                        Case Else : Return True
-                    End Select
-
-            End Select
-
-            Return False
-        End Get
-    End Property
-
-    <VSEditor("tblDLInvoiceLine", "SubsidyAmt")>
-    Public ReadOnly Property Term1InvoiceLineID_SubsidyAmt As Decimal
-        Get
-            If Bootstrapper.IsDesignMode = True Then Return Decimal.Parse("1")
-            Dim lvm = Term1InvoiceLineID_DLInvoiceLineLK
-            If lvm Is Nothing Then
-                Return Nothing
-            End If
-            Return lvm.SubsidyAmt
-        End Get
-    End Property
-
-    Public ReadOnly Property Term1InvoiceLineID_SubsidyAmt_Formatted As String
-        Get
-            Dim formattedValue = ""
-            If Me.UserGetFormattedValue("Term1InvoiceLineID_SubsidyAmt", formattedValue) = False Then
-                ' The "c" format uses the current culture's currency. For example, 12.5 becomes
-                ' "£12.50" under en-GB, and a subsidy amount that has not loaded yet shows as a
-                ' zero amount.
-                formattedValue = String.Format("{0:c}", Me.Term1InvoiceLineID_SubsidyAmt)
-            End If
-            Return formattedValue
-        End Get
-    End Property
 
 End Class

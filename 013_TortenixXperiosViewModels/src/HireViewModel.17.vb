@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class HireViewModel
-    Inherits PupilActivityViewModel
 
 
 #Region "   Term4InvoiceLineID_LedgerCode"

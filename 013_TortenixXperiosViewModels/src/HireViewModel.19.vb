@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Models.VMODLTerm6Activity
 Imports TruncateTo = Tortenix.Xperios.Core.TortenixCoreEnums.TruncateTextToEnum
 
 Partial Public Class HireViewModel
-    Inherits PupilActivityViewModel
 
 #Region "Invoice Fields"
 

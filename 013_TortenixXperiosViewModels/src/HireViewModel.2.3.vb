@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class HireViewModel
-    Inherits PupilActivityViewModel
 
   ''' <summary>
   ''' Booker is shown in Input mode only when it is not Nothing.
@@ -439,13 +438,6 @@ Partial Public Class HireViewModel
     End Get
   End Property
 
-  Public Overrides ReadOnly Property Debtor_ToolTip As String
-    Get
-      Dim _UserDefinedToolTip As String = Me.UserDefinedToolTip("Debtor")
-      If _UserDefinedToolTip = "" Then _UserDefinedToolTip = ""
-      Return _UserDefinedToolTip
-    End Get
-  End Property
 
   Public ReadOnly Property DeliveryAmt_Formatted() As String
     Get
@@ -519,126 +511,16 @@ Partial Public Class HireViewModel
     End Get
   End Property
 
-  <VSEditor("tblHire", "DeliveryOffered")>
-  Public Property DeliveryOffered As Boolean
-    Get
-      If Bootstrapper.IsDesignMode Then Return False
-      If ItemModel IsNot Nothing Then Return ItemModel.DeliveryOffered
-      Dim xx As HireViewModel = Me.LKHireViewModel
-      If xx IsNot Nothing Then Return xx.GetValue(Of Boolean)("DeliveryOffered")
-      Return False
-    End Get
-    Set(value As Boolean)
-      If ItemModel IsNot Nothing Then
-        Dim _OldValue = CType(ItemModel, HireModel).DeliveryOffered
-        Dim _Changed As Boolean = Me.ChangePropertyValue(Of Boolean)(CType(ItemModel, HireModel).DeliveryOffered, value, "DeliveryOffered")
-        ' Only DeliveryOffered itself is raised, since no property here derives from it.
-        If _Changed Then Me.RaisePropertyChanged("DeliveryOffered")
-        ItemModel.MarkAsModified()
-        If Me.Attached Then ParentCollection.Modified = True
-        Me.Modified = True
-        Me.PropertyModified(Of Boolean)("DeliveryOffered", _OldValue, True)
-
-      End If
-    End Set
-  End Property
 
 
-  Public ReadOnly Property DeliveryOffered_Label As String
-    Get
-      Dim _Result As String = ""
-      If Not Me.UserGetLabelDsc("DeliveryOffered", _Result) Then _Result = XperiosLanguage.GetLanguageString("DeliveryOffered", "Delivery Offered")
-      Return _Result
-    End Get
-  End Property
 
 
-  Public ReadOnly Property DeliveryOffered_Visible As Boolean
-    Get
-      Select Case UserCodeCheckVisibility("DeliveryOffered")
-        Case TortenixCoreEnums.CheckVisibilityEnum.Hide
-          Return False
-        Case TortenixCoreEnums.CheckVisibilityEnum.Show
-          Return True
-        Case TortenixCoreEnums.CheckVisibilityEnum.KeepCurrentValue
-          ' Under KeepCurrentValue this field is shown whatever the view mode, because its value
-          ' is never tested.
-          If ViewMode = TortenixCoreEnums.ViewModeEnum.Input Then
-          Else
-          End If
-          Return True
-      End Select
-      Return Nothing
-    End Get
-  End Property
-
-  Public ReadOnly Property DeliveryOffered_ToolTip As String
-    Get
-      Dim _UserDefinedToolTip As String = Me.UserDefinedToolTip("DeliveryOffered")
-      If _UserDefinedToolTip = "" Then _UserDefinedToolTip = ""
-      Return _UserDefinedToolTip
-    End Get
-  End Property
-
-  <VSEditor("tblHire", "DeliveryRequired")>
-  Public Property DeliveryRequired As Boolean
-    Get
-      If Bootstrapper.IsDesignMode Then Return False
-      If ItemModel IsNot Nothing Then Return ItemModel.DeliveryRequired
-      Dim xx As HireViewModel = Me.LKHireViewModel
-      If xx IsNot Nothing Then Return xx.GetValue(Of Boolean)("DeliveryRequired")
-      Return False
-    End Get
-    Set(value As Boolean)
-      If ItemModel IsNot Nothing Then
-        Dim _OldValue = CType(ItemModel, HireModel).DeliveryRequired
-        Dim _Changed As Boolean = Me.ChangePropertyValue(Of Boolean)(CType(ItemModel, HireModel).DeliveryRequired, value, "DeliveryRequired")
-        ' Only DeliveryRequired itself is raised, since no property here derives from it.
-        If _Changed Then Me.RaisePropertyChanged("DeliveryRequired")
-        ItemModel.MarkAsModified()
-        If Me.Attached Then ParentCollection.Modified = True
-        Me.Modified = True
-        Me.PropertyModified(Of Boolean)("DeliveryRequired", _OldValue, True)
-
-      End If
-    End Set
-  End Property
 
 
-  Public ReadOnly Property DeliveryRequired_Label As String
-    Get
-      Dim _Result As String = ""
-      If Not Me.UserGetLabelDsc("DeliveryRequired", _Result) Then _Result = XperiosLanguage.GetLanguageString("DeliveryRequired", "Delivery Required")
-      Return _Result
-    End Get
-  End Property
 
 
-  Public ReadOnly Property DeliveryRequired_Visible As Boolean
-    Get
-      Select Case UserCodeCheckVisibility("DeliveryRequired")
-        Case TortenixCoreEnums.CheckVisibilityEnum.Hide
-          Return False
-        Case TortenixCoreEnums.CheckVisibilityEnum.Show
-          Return True
-        Case TortenixCoreEnums.CheckVisibilityEnum.KeepCurrentValue
-          ' Under KeepCurrentValue this field is shown whatever the view mode, as with
-          ' DeliveryOffered.
-          If ViewMode = TortenixCoreEnums.ViewModeEnum.Input Then
-          Else
-          End If
-          Return True
-      End Select
-      Return Nothing
-    End Get
-  End Property
 
-  Public ReadOnly Property DeliveryRequired_ToolTip As String
-    Get
-      Dim _UserDefinedToolTip As String = Me.UserDefinedToolTip("DeliveryRequired")
-      If _UserDefinedToolTip = "" Then _UserDefinedToolTip = ""
-      Return _UserDefinedToolTip
-    End Get
-  End Property
+
+
 
 End Class

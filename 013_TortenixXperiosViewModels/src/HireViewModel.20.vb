@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.ViewModels.ViewModelsHelpersClass
 
 Partial Public Class HireViewModel
-    Inherits PupilActivityViewModel
 
 #Region "LeaveRequestNotificationDate"
 

@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public Class HireViewModel
-    Inherits PupilActivityViewModel
 
 #Region "Progressed From Layout Controls"
 #Region "Progressed From - Status Visibility"

@@ -9,221 +9,32 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class HireViewModel
-  Inherits PupilActivityViewModel
 
 #Region "Property Term3InvoiceLineID_Narrative: Narrative"
 
-  ''' <summary>
-  ''' The Term3InvoiceLineID_ properties are read-only views of the linked invoice line. Each field
-  ''' has a label, a visibility rule and, where needed, a formatted text.
-  ''' </summary>
-  Public ReadOnly Property Term3InvoiceLineID_Narrative_Label As String
-    Get
-      Dim strLabel As String = ""
-      ' UserGetLabelDsc fills strLabel only when user code supplies a label. Otherwise the label
-      ' comes from the language lookup.
-      If UserGetLabelDsc("Term3InvoiceLineID_Narrative", strLabel) = False Then
-        strLabel = XperiosLanguage.GetLanguageString("Narrative", "Narrative")
-      End If
-      Return strLabel
-    End Get
-  End Property
 
-  Public ReadOnly Property Term3InvoiceLineID_Narrative_Visible As Boolean
-    Get
-      ' An explicit True or False from user code always wins. UseDefault applies the rule below,
-      ' and any other result hides the field.
-      Select Case UserCodeCheckVisibility("Term3InvoiceLineID_Narrative")
-        Case CheckVisibilityEnum.False
-          Return False
-        Case CheckVisibilityEnum.True
-          Return True
-        Case CheckVisibilityEnum.UseDefault
-          ' In read-only mode an empty narrative has nothing to show, so it is hidden. In other
-          ' modes it is always shown.
-          If ViewMode = ViewModeEnum.ReadOnly Then
-            If Term3InvoiceLineID_Narrative = "" Then
-              Return False
-            Else
-              Return True
-            End If
-          Else
-            Return True
-          End If
-        Case Else
-          Return False
-      End Select
-    End Get
-  End Property
 
 #End Region 'Property Narrative
 
 #Region "Property Term3InvoiceLineID_LedgerCode: Ledger Code. "
 
-  <VSEditor("tblDLInvoiceLine", "LedgerCode", "")>
-  Public ReadOnly Property Term3InvoiceLineID_LedgerCode As System.Guid
-    Get
-      ' In design mode a fixed value is returned and the invoice line lookup is never touched.
-      If Bootstrapper.IsDesignMode = True Then
-        Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-      Else
-        Return Me.Term3InvoiceLineID_DLInvoiceLineLK?.LedgerCode
-      End If
-    End Get
-  End Property
 
-  Public ReadOnly Property Term3InvoiceLineID_LedgerCode_Label As String
-    Get
-      Dim strLabel As String = ""
-      If UserGetLabelDsc("Term3InvoiceLineID_LedgerCode", strLabel) = False Then
-        strLabel = XperiosLanguage.GetLanguageString("LedgerCode", "Ledger Code")
-      End If
-      Return strLabel
-    End Get
-  End Property
 
-  Public ReadOnly Property Term3InvoiceLineID_LedgerCode_Visible As Boolean
-    Get
-      Select Case UserCodeCheckVisibility("Term3InvoiceLineID_LedgerCode")
-        Case CheckVisibilityEnum.False
-          Return False
-        Case CheckVisibilityEnum.True
-          Return True
-        ' Under UseDefault these fields are shown in every view mode, even when the linked value
-        ' is empty.
-        Case CheckVisibilityEnum.UseDefault
-          Dim mode As ViewModeEnum = ViewMode
-          Return True
-      End Select
-      Return False
-    End Get
-  End Property
 
 #End Region 'Property LedgerCode
 
 #Region "Property Term3InvoiceLineID_ServiceType: Service Type. "
 
-  <VSEditor("tblDLInvoiceLine", "ServiceType", "")>
-  Public ReadOnly Property Term3InvoiceLineID_ServiceType As System.Guid
-    Get
-      If Bootstrapper.IsDesignMode = True Then
-        Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-      Else
-        Return Me.Term3InvoiceLineID_DLInvoiceLineLK?.ServiceType
-      End If
-    End Get
-  End Property
 
-  Public ReadOnly Property Term3InvoiceLineID_ServiceType_Label As String
-    Get
-      Dim strLabel As String = ""
-      If UserGetLabelDsc("Term3InvoiceLineID_ServiceType", strLabel) = False Then
-        strLabel = XperiosLanguage.GetLanguageString("ServiceType", "Service Type")
-      End If
-      Return strLabel
-    End Get
-  End Property
 
-  Public ReadOnly Property Term3InvoiceLineID_ServiceType_Visible As Boolean
-    Get
-      Select Case UserCodeCheckVisibility("Term3InvoiceLineID_ServiceType")
-        Case CheckVisibilityEnum.False
-          Return False
-        Case CheckVisibilityEnum.True
-          Return True
-        Case CheckVisibilityEnum.UseDefault
-          Dim mode As ViewModeEnum = ViewMode
-          Return True
-      End Select
-      Return False
-    End Get
-  End Property
 
 #End Region 'Property ServiceType
 
 #Region "Property Term3InvoiceLineID_SourceType: Source Type"
 
-  <VSEditor("tblDLInvoiceLine", "SourceType", "")>
-  Public ReadOnly Property Term3InvoiceLineID_SourceType As Byte
-    Get
-      If Bootstrapper.IsDesignMode = True Then
-        Return 0
-      Else
-        Return Me.Term3InvoiceLineID_DLInvoiceLineLK?.SourceType
-      End If
-    End Get
-  End Property
 
-  Public ReadOnly Property Term3InvoiceLineID_SourceType_Formatted As String
-    Get
-      Dim strFormattedValue As String = ""
-      ' A formatted value supplied by UserGetFormattedValue replaces the built-in text completely.
-      If UserGetFormattedValue("Term3InvoiceLineID_SourceType", strFormattedValue) = False Then
-        ' SourceType is stored as a Byte and compared against the enum values. Any value not
-        ' listed here formats as an empty string.
-        Select Case Me.Term3InvoiceLineID_SourceType
-          Case AccountTransaction.SourceTypeEnum.Manual
-            strFormattedValue = "Manual"
-          Case AccountTransaction.SourceTypeEnum.TuitionCharge
-            strFormattedValue = "Tuition Charge"
-          Case AccountTransaction.SourceTypeEnum.Audition
-            strFormattedValue = "Audition"
-          Case AccountTransaction.SourceTypeEnum.EventCharge
-            strFormattedValue = "Event Charge"
-          Case AccountTransaction.SourceTypeEnum.StudyCharge
-            strFormattedValue = "Study Charge"
-          Case AccountTransaction.SourceTypeEnum.ExamSessionCharge
-            strFormattedValue = "Exam Session Charge"
-          Case AccountTransaction.SourceTypeEnum.GroupMembershipExtra
-            strFormattedValue = "Group Membership Extra"
-          Case AccountTransaction.SourceTypeEnum.EventExtra
-            strFormattedValue = "Event Extra"
-          Case AccountTransaction.SourceTypeEnum.ExamSessionAccompanist
-            strFormattedValue = "Exam Session Accompanist"
-          Case AccountTransaction.SourceTypeEnum.DeliveryCharge
-            strFormattedValue = "Delivery Charge"
-          Case AccountTransaction.SourceTypeEnum.GroupMembership
-            strFormattedValue = "Group Membership"
-          Case AccountTransaction.SourceTypeEnum.HireCharge
-            strFormattedValue = "Hire Charge"
-          Case AccountTransaction.SourceTypeEnum.SchoolContract
-            strFormattedValue = "School Contract"
-          Case AccountTransaction.SourceTypeEnum.TuitionSubsidy
-            strFormattedValue = "Tuition Subsidy"
-          Case AccountTransaction.SourceTypeEnum.HireSubsidy
-            strFormattedValue = "Hire Subsidy"
-          Case Else
-            strFormattedValue = ""
-        End Select
-      End If
-      Return strFormattedValue
-    End Get
-  End Property
 
-  Public ReadOnly Property Term3InvoiceLineID_SourceType_Label As String
-    Get
-      Dim strLabel As String = ""
-      If UserGetLabelDsc("Term3InvoiceLineID_SourceType", strLabel) = False Then
-        strLabel = XperiosLanguage.GetLanguageString("SourceType", "Source Type")
-      End If
-      Return strLabel
-    End Get
-  End Property
 
-  Public ReadOnly Property Term3InvoiceLineID_SourceType_Visible As Boolean
-    Get
-      Select Case UserCodeCheckVisibility("Term3InvoiceLineID_SourceType")
-        Case CheckVisibilityEnum.False
-          Return False
-        Case CheckVisibilityEnum.True
-          Return True
-        Case CheckVisibilityEnum.UseDefault
-          Dim mode As ViewModeEnum = ViewMode
-          Return True
-      End Select
-      Return False
-    End Get
-  End Property
 
   ''' <summary>
   ''' These per-option flags are keyed by field name plus source type name. By default every option
@@ -706,17 +517,6 @@ Partial Public Class HireViewModel
 
 #End Region 'Property Reference
 
-  Public Async Function EnsureTerm4InvoiceLineID_DLInvoiceLineLKLoadedAsync() As Task
-    ' Loads only when nothing is cached or the cached line belongs to another ID. Callers that
-    ' need the lookup filled before reading it should await this rather than rely on the property
-    ' getter. When Term4InvoiceLineID is Nothing, the ID comparison is not True, so the load is
-    ' still called.
-    If m_Term4InvoiceLineID_DLInvoiceLineLK IsNot Nothing AndAlso m_Term4InvoiceLineID_DLInvoiceLineLK.ID = Me.Term4InvoiceLineID Then
-      'do nothing 
-    Else
-      Await LoadTerm4InvoiceLineID_DLInvoiceLineLKAsync()
-    End If
-  End Function
 
 #Region "Property Term4InvoiceLineID_DLInvoiceLineLK: tblDLInvoiceLine.ID "
 

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Client
 Imports Tortenix.Xperios.Models
 
 Partial Public Class HireViewModel
-    Inherits PupilActivityViewModel
 
 #Region "Progressed From Details"
 

@@ -3,7 +3,6 @@ Imports Tortenix.Core.ViewModels
 Imports Tortenix.Xperios.Models
 
 Partial Public Class HireViewModel
-    Inherits Tortenix.Xperios.Shared.ViewModels.PupilActivityViewModel
 
 #Region "DLInvoiceLine Fields"
 #Region "TransID"
@@ -389,428 +388,50 @@ Partial Public Class HireViewModel
         End Get
     End Property
 
-    Public ReadOnly Property Term4InvoiceLineID_SubsidyTransLineID_Label As String
-        Get
-            Dim value As String = ""
-            If Not UserGetLabelDsc("Term4InvoiceLineID_SubsidyTransLineID", value) Then
-                value = [Shared].ViewModels.XperiosLanguage.GetLanguageString("SubsidyTransLineID", "Subsidy Trans Line ID")
-            End If
-            Return value
-        End Get
-    End Property
 
-    Public ReadOnly Property Term4InvoiceLineID_SubsidyTransLineID_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Term4InvoiceLineID_SubsidyTransLineID")
-                Case TortenixCoreEnums.CheckVisibilityEnum.NoAllowEdit
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.NoClearValue
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.NoUserCode
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Browse Then
-                        ' The empty test is HasValue, so a missing subsidy transaction line hides
-                        ' the field in Browse only.
-                        If Me.Term4InvoiceLineID_SubsidyTransLineID.HasValue = False Then
-                            Return False
-                        End If
-                    End If
-                    Return True
-                Case Else
-                    Return False
-            End Select
-
-        End Get
-    End Property
 
 
 #End Region
 #Region "Bursary1"
-    <VSEditor("tblDLInvoiceLine", "Bursary1")>
-    Public ReadOnly Property Term4InvoiceLineID_Bursary1 As Guid?
-        Get
-            If Bootstrapper.IsDesignMode = True Then
-                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            End If
-            Dim retVal As Guid? = Me.Term4InvoiceLineID_DLInvoiceLineLK?.Bursary1
-            Return retVal
-        End Get
-    End Property
 
-    Public ReadOnly Property Term4InvoiceLineID_Bursary1_Label As String
-        Get
-            Dim value As String = ""
-            If Not UserGetLabelDsc("Term4InvoiceLineID_Bursary1", value) Then
-                value = [Shared].ViewModels.XperiosLanguage.GetLanguageString("Bursary1", "Bursary 1")
-            End If
-            Return value
-        End Get
-    End Property
 
-    Public ReadOnly Property Term4InvoiceLineID_Bursary1_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Term4InvoiceLineID_Bursary1")
-                Case TortenixCoreEnums.CheckVisibilityEnum.NoAllowEdit
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.NoClearValue
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.NoUserCode
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Browse Then
-                        ' Bursary1 is nullable, so in Browse the field hides only when no value is
-                        ' set.
-                        If Me.Term4InvoiceLineID_Bursary1.HasValue = False Then
-                            Return False
-                        End If
-                    End If
-                    Return True
-                Case Else
-                    Return False
-            End Select
-
-        End Get
-    End Property
 
 
 #End Region
 #Region "Bursary2"
-    <VSEditor("tblDLInvoiceLine", "Bursary2")>
-    Public ReadOnly Property Term4InvoiceLineID_Bursary2 As Guid?
-        Get
-            If Bootstrapper.IsDesignMode = True Then
-                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            End If
-            Dim retVal As Guid? = Me.Term4InvoiceLineID_DLInvoiceLineLK?.Bursary2
-            Return retVal
-        End Get
-    End Property
 
-    Public ReadOnly Property Term4InvoiceLineID_Bursary2_Label As String
-        Get
-            Dim value As String = ""
-            If Not UserGetLabelDsc("Term4InvoiceLineID_Bursary2", value) Then
-                value = [Shared].ViewModels.XperiosLanguage.GetLanguageString("Bursary2", "Bursary 2")
-            End If
-            Return value
-        End Get
-    End Property
 
-    Public ReadOnly Property Term4InvoiceLineID_Bursary2_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Term4InvoiceLineID_Bursary2")
-                Case TortenixCoreEnums.CheckVisibilityEnum.NoAllowEdit
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.NoClearValue
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.NoUserCode
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Browse Then
-                        ' Bursary2 follows the same rule as Bursary1, and the two are checked
-                        ' independently of each other.
-                        If Me.Term4InvoiceLineID_Bursary2.HasValue = False Then
-                            Return False
-                        End If
-                    End If
-                    Return True
-                Case Else
-                    Return False
-            End Select
-
-        End Get
-    End Property
 
 
 #End Region
 #Region "Bursary1Amt"
-    <VSEditor("tblDLInvoiceLine", "Bursary1Amt")>
-    Public ReadOnly Property Term4InvoiceLineID_Bursary1Amt As Decimal
-        Get
-            If Bootstrapper.IsDesignMode = True Then
-                Return 1
-            End If
-            Dim retVal As Decimal = Me.Term4InvoiceLineID_DLInvoiceLineLK?.Bursary1Amt
-            Return retVal
-        End Get
-    End Property
-    Public ReadOnly Property Term4InvoiceLineID_Bursary1Amt_Formatted As String
-        Get
-            Dim value As String = ""
-            If Not UserGetFormattedValue("Term4InvoiceLineID_Bursary1Amt", value) Then
-                value = String.Format("{0:c}", Me.Term4InvoiceLineID_Bursary1Amt)
-            End If
 
-            Return value
-        End Get
-    End Property
-    Public ReadOnly Property Term4InvoiceLineID_Bursary1Amt_Label As String
-        Get
-            Dim value As String = ""
-            If Not UserGetLabelDsc("Term4InvoiceLineID_Bursary1Amt", value) Then
-                value = [Shared].ViewModels.XperiosLanguage.GetLanguageString("Bursary1Amt", "Bursary 1Amt")
-            End If
-            Return value
-        End Get
-    End Property
-
-    Public ReadOnly Property Term4InvoiceLineID_Bursary1Amt_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Term4InvoiceLineID_Bursary1Amt")
-                Case TortenixCoreEnums.CheckVisibilityEnum.NoAllowEdit
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.NoClearValue
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.NoUserCode
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Browse Then
-                        ' In Browse, the Bursary1 amount hides at 0 whether or not Bursary1 itself
-                        ' has a value, because each field tests only its own property.
-                        If Me.Term4InvoiceLineID_Bursary1Amt = 0 Then
-                            Return False
-                        End If
-                    End If
-                    Return True
-                Case Else
-                    Return False
-            End Select
-
-        End Get
-    End Property
 
 
 #End Region
 #Region "Bursary2Amt"
-    <VSEditor("tblDLInvoiceLine", "Bursary2Amt")>
-    Public ReadOnly Property Term4InvoiceLineID_Bursary2Amt As Decimal
-        Get
-            If Bootstrapper.IsDesignMode = True Then
-                Return 1
-            End If
-            Dim retVal As Decimal = Me.Term4InvoiceLineID_DLInvoiceLineLK?.Bursary2Amt
-            Return retVal
-        End Get
-    End Property
-    Public ReadOnly Property Term4InvoiceLineID_Bursary2Amt_Formatted As String
-        Get
-            Dim value As String = ""
-            If Not UserGetFormattedValue("Term4InvoiceLineID_Bursary2Amt", value) Then
-                value = String.Format("{0:c}", Me.Term4InvoiceLineID_Bursary2Amt)
-            End If
 
-            Return value
-        End Get
-    End Property
-    Public ReadOnly Property Term4InvoiceLineID_Bursary2Amt_Label As String
-        Get
-            Dim value As String = ""
-            If Not UserGetLabelDsc("Term4InvoiceLineID_Bursary2Amt", value) Then
-                value = [Shared].ViewModels.XperiosLanguage.GetLanguageString("Bursary2Amt", "Bursary 2Amt")
-            End If
-            Return value
-        End Get
-    End Property
-
-    Public ReadOnly Property Term4InvoiceLineID_Bursary2Amt_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Term4InvoiceLineID_Bursary2Amt")
-                Case TortenixCoreEnums.CheckVisibilityEnum.NoAllowEdit
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.NoClearValue
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.NoUserCode
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Browse Then
-                        ' In Browse, the Bursary2 amount hides at 0, independent of Bursary2.
-                        If Me.Term4InvoiceLineID_Bursary2Amt = 0 Then
-                            Return False
-                        End If
-                    End If
-                    Return True
-                Case Else
-                    Return False
-            End Select
-
-        End Get
-    End Property
 
 
 #End Region
 #Region "Remission"
-    <VSEditor("tblDLInvoiceLine", "Remission")>
-    Public ReadOnly Property Term4InvoiceLineID_Remission As Guid?
-        Get
-            If Bootstrapper.IsDesignMode = True Then
-                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            End If
-            Dim retVal As Guid? = Me.Term4InvoiceLineID_DLInvoiceLineLK?.Remission
-            Return retVal
-        End Get
-    End Property
 
-    Public ReadOnly Property Term4InvoiceLineID_Remission_Label As String
-        Get
-            Dim value As String = ""
-            If Not UserGetLabelDsc("Term4InvoiceLineID_Remission", value) Then
-                value = [Shared].ViewModels.XperiosLanguage.GetLanguageString("Remission", "Remission")
-            End If
-            Return value
-        End Get
-    End Property
 
-    Public ReadOnly Property Term4InvoiceLineID_Remission_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Term4InvoiceLineID_Remission")
-                Case TortenixCoreEnums.CheckVisibilityEnum.NoAllowEdit
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.NoClearValue
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.NoUserCode
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Browse Then
-                        ' Remission is nullable, so in Browse the field hides only when it has no
-                        ' value.
-                        If Me.Term4InvoiceLineID_Remission.HasValue = False Then
-                            Return False
-                        End If
-                    End If
-                    Return True
-                Case Else
-                    Return False
-            End Select
-
-        End Get
-    End Property
 
 
 #End Region
 #Region "RemissionAmt"
-    <VSEditor("tblDLInvoiceLine", "RemissionAmt")>
-    Public ReadOnly Property Term4InvoiceLineID_RemissionAmt As Decimal
-        Get
-            If Bootstrapper.IsDesignMode = True Then
-                Return 1
-            End If
-            Dim retVal As Decimal = Me.Term4InvoiceLineID_DLInvoiceLineLK?.RemissionAmt
-            Return retVal
-        End Get
-    End Property
-    Public ReadOnly Property Term4InvoiceLineID_RemissionAmt_Formatted As String
-        Get
-            Dim value As String = ""
-            If Not UserGetFormattedValue("Term4InvoiceLineID_RemissionAmt", value) Then
-                value = String.Format("{0:c}", Me.Term4InvoiceLineID_RemissionAmt)
-            End If
 
-            Return value
-        End Get
-    End Property
-    Public ReadOnly Property Term4InvoiceLineID_RemissionAmt_Label As String
-        Get
-            Dim value As String = ""
-            If Not UserGetLabelDsc("Term4InvoiceLineID_RemissionAmt", value) Then
-                value = [Shared].ViewModels.XperiosLanguage.GetLanguageString("RemissionAmt", "Remission Amt")
-            End If
-            Return value
-        End Get
-    End Property
-
-    Public ReadOnly Property Term4InvoiceLineID_RemissionAmt_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Term4InvoiceLineID_RemissionAmt")
-                Case TortenixCoreEnums.CheckVisibilityEnum.NoAllowEdit
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.NoClearValue
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.NoUserCode
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Browse Then
-                        ' In Browse, a remission amount of 0 hides the field, independent of
-                        ' Remission.
-                        If Me.Term4InvoiceLineID_RemissionAmt = 0 Then
-                            Return False
-                        End If
-                    End If
-                    Return True
-                Case Else
-                    Return False
-            End Select
-
-        End Get
-    End Property
 
 
 #End Region
 #Region "DiscountCodeID"
-    <VSEditor("tblDLInvoiceLine", "DiscountCodeID")>
-    Public ReadOnly Property Term4InvoiceLineID_DiscountCodeID As Guid?
-        Get
-            If Bootstrapper.IsDesignMode = True Then
-                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            End If
-            Dim retVal As Guid? = Me.Term4InvoiceLineID_DLInvoiceLineLK?.DiscountCodeID
-            Return retVal
-        End Get
-    End Property
 
-    Public ReadOnly Property Term4InvoiceLineID_DiscountCodeID_Label As String
-        Get
-            Dim value As String = ""
-            If Not UserGetLabelDsc("Term4InvoiceLineID_DiscountCodeID", value) Then
-                value = [Shared].ViewModels.XperiosLanguage.GetLanguageString("DiscountCodeID", "Discount Code ID")
-            End If
-            Return value
-        End Get
-    End Property
 
-    Public ReadOnly Property Term4InvoiceLineID_DiscountCodeID_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Term4InvoiceLineID_DiscountCodeID")
-                Case TortenixCoreEnums.CheckVisibilityEnum.NoAllowEdit
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.NoClearValue
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.NoUserCode
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Browse Then
-                        ' DiscountCodeID is nullable, so in Browse the field hides only when no
-                        ' discount code is set.
-                        If Me.Term4InvoiceLineID_DiscountCodeID.HasValue = False Then
-                            Return False
-                        End If
-                    End If
-                    Return True
-                Case Else
-                    Return False
-            End Select
-
-        End Get
-    End Property
 
 
 #End Region
 #Region "DiscountCodeAmt"
-    <VSEditor("tblDLInvoiceLine", "DiscountCodeAmt")>
-    Public ReadOnly Property Term4InvoiceLineID_DiscountCodeAmt As Decimal
-        Get
-            If Bootstrapper.IsDesignMode = True Then
-                Return 1
-            End If
-            Dim retVal As Decimal = Me.Term4InvoiceLineID_DLInvoiceLineLK?.DiscountCodeAmt
-            Return retVal
-        End Get
-    End Property
-    Public ReadOnly Property Term4InvoiceLineID_DiscountCodeAmt_Formatted As String
-        Get
-            Dim value As String = ""
-            If Not UserGetFormattedValue("Term4InvoiceLineID_DiscountCodeAmt", value) Then
-                ' The discount amount uses the same currency format as the other amounts, for
-                ' example "£5.00" under en-GB, unless the hook supplies its own text.
-                value = String.Format("{0:c}", Me.Term4InvoiceLineID_DiscountCodeAmt)
-            End If
-
-            Return value
-        End Get
-    End Property
-    Public ReadOnly Property Term4InvoiceLineID_DiscountCodeAmt_Label As String
-        Get
-            Dim value As String = ""
-            If Not UserGetLabelDsc("Term4InvoiceLineID_DiscountCodeAmt", value) Then
-                value = [Shared].ViewModels.XperiosLanguage.GetLanguageString("DiscountCodeAmt", "Discount Code Amt")
-            End If
-            Return value
-        End Get
-    End Property
 
 #End Region
 #End Region

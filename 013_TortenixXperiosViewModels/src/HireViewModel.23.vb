@@ -2,7 +2,6 @@ Imports System.Threading
 Imports Tortenix.Xperios.Core
 
 Partial Public Class HireViewModel
-    Inherits PupilActivityViewModel
 
 #Region "Business Rule Logic -  FieldMapping "
 

@@ -9,7 +9,6 @@ Imports Tortenix.Xperios.Models
 
 #Region "HireViewModel"
 Partial Public Class HireViewModel
-    Inherits PupilActivityViewModel
 
 #Region "Lookups"
 

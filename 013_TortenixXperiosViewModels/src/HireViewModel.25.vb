@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Client
 Imports Tortenix.Xperios.Core
 
 Partial Public Class HireViewModel
-    Inherits PupilActivityViewModel
 #Region "TransferedFrom_DebtorContactName_Visible"
     ''' <summary>
     ''' Per-user visibility wins. A Hide or Show result from UserCodeCheckVisibility is final,

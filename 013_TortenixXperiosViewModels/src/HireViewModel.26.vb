@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class HireViewModel
-    Inherits PupilActivityViewModel
 
 #Region "Database Columns - Properties"
 

@@ -5,8 +5,7 @@ Imports Tortenix.Xperios.DataProxy
 
 
 ''' <summary>Generic Class specifically for Hire ViewModel, so that code completion have properties for Pupil, Contact for PupilID and Contact1 - Contact4 for Contact1ID.. </summary>
-Public Class HireViewModel
-    Inherits PupilActivityViewModel
+Public Partial Class HireViewModel
 
 
 #Region "PupilID : Pupil (Pupil object linked through [PupilID])"

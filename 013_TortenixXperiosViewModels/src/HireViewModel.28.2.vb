@@ -3,41 +3,8 @@ Imports Tortenix.Core.ViewModels
 Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class HireViewModel
-    Inherits PupilActivityViewModel
 
 #Region "Term5InvoiceLineID_SourceType"
-    Public ReadOnly Property Term5InvoiceLineID_SourceType_DeliveryCharge_Visible As Boolean
-        Get
-            ' The source-type flags have no core condition of their own. They are shown unless
-            ' a user override hides them, and any unlisted enum value hides them.
-            Select Case UserCodeCheckVisibility("Term5InvoiceLineID_SourceType_DeliveryCharge")
-                Case TortenixCoreEnums.CheckVisibilityEnum.NoOverideForceHidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.NoOverideForceVisible
-                    Return True
-                ' With no user code and no override, the flag is shown.
-                Case TortenixCoreEnums.CheckVisibilityEnum.NoCodeNoOverrideProcessCoreCondition
-                    Return True
-                ' Any result not listed above hides the field.
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
-    Public ReadOnly Property Term5InvoiceLineID_SourceType_GroupMembership_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Term5InvoiceLineID_SourceType_GroupMembership")
-                Case TortenixCoreEnums.CheckVisibilityEnum.NoOverideForceHidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.NoOverideForceVisible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.NoCodeNoOverrideProcessCoreCondition
-                    Return True
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
     Public ReadOnly Property Term5InvoiceLineID_SourceType_HireCharge_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("Term5InvoiceLineID_SourceType_HireCharge")
@@ -325,21 +292,6 @@ Partial Public Class HireViewModel
 #End Region
 
 #Region "Term6InvoiceLineID_DLInvoiceLineLK"
-    ''' <summary>
-    ''' This is the awaitable way to get the Term6 lookup. It does nothing when there is no ID,
-    ''' or when the cached line already has the current ID. Otherwise it awaits the load, unlike
-    ''' the property getter, which only starts one.
-    ''' </summary>
-    Public Async Function EnsureTerm6InvoiceLineID_DLInvoiceLineLKLoadedAsync() As Task
-        ' Unlike the getter, an empty ID leaves any cached line in place here.
-        If Not Term6InvoiceLineID.HasValue Then Exit Function
-        If m_Term6InvoiceLineID_DLInvoiceLineLK IsNot Nothing Then
-            ' This compares against the current ID, so a line cached for an earlier ID is
-            ' reloaded rather than reused.
-            If m_Term6InvoiceLineID_DLInvoiceLineLK.ID = Term6InvoiceLineID Then Exit Function  'Already ensured
-        End If
-        Await Term6InvoiceLineID_DLInvoiceLineLKLoadAsync()
-    End Function
     Public Property Term6InvoiceLineID_DLInvoiceLineLK As LKDLInvoiceLineViewModel
         Get
             If Term6InvoiceLineID.HasValue Then
@@ -430,281 +382,24 @@ Partial Public Class HireViewModel
 #End Region
 
 #Region "Term6InvoiceLineID_TransLineNo"
-    <VSEditor("tblDLInvoiceLine", "TransLineNo")>
-    Public ReadOnly Property Term6InvoiceLineID_TransLineNo As Integer
-        Get
-            ' The design-mode line number is 1, so it is non-zero and visible in the designer.
-            If Bootstrapper.IsDesignMode Then Return 1
-            Return Term6InvoiceLineID_DLInvoiceLineLK?.TransLineNo
-        End Get
-    End Property
-    Public ReadOnly Property Term6InvoiceLineID_TransLineNo_Label As String
-        Get
-            Dim Label As String = ""
-            If Not UserGetLabelDsc("Term6InvoiceLineID_TransLineNo", Label) Then Label = XperiosLanguage.GetLanguageString("TransLineNo", "Trans Line No")
-            Return Label
-        End Get
-    End Property
-    Public ReadOnly Property Term6InvoiceLineID_TransLineNo_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Term6InvoiceLineID_TransLineNo")
-                Case TortenixCoreEnums.CheckVisibilityEnum.NoOverideForceHidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.NoOverideForceVisible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.NoCodeNoOverrideProcessCoreCondition
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
-                        'No Overide - So Check for Core Condition...
-                        If Term6InvoiceLineID_TransLineNo = 0 Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 #End Region
 
 #Region "Term6InvoiceLineID_VATCode"
-    <VSEditor("tblDLInvoiceLine", "VATCode")>
-    Public ReadOnly Property Term6InvoiceLineID_VATCode As System.Guid
-        Get
-            If Bootstrapper.IsDesignMode Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Return Term6InvoiceLineID_DLInvoiceLineLK?.VATCode
-        End Get
-    End Property
-    Public ReadOnly Property Term6InvoiceLineID_VATCode_Label As String
-        Get
-            Dim Label As String = ""
-            If Not UserGetLabelDsc("Term6InvoiceLineID_VATCode", Label) Then Label = XperiosLanguage.GetLanguageString("VATCode", "VATCode")
-            Return Label
-        End Get
-    End Property
-    Public ReadOnly Property Term6InvoiceLineID_VATCode_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Term6InvoiceLineID_VATCode")
-                Case TortenixCoreEnums.CheckVisibilityEnum.NoOverideForceHidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.NoOverideForceVisible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.NoCodeNoOverrideProcessCoreCondition
-                    ' VATCode has no empty test. It is visible in every mode, and only a user
-                    ' override can hide it.
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
-                        Return True
-                    Else
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 #End Region
 
 #Region "Term6InvoiceLineID_VATRate"
-    <VSEditor("tblDLInvoiceLine", "VATRate")>
-    Public ReadOnly Property Term6InvoiceLineID_VATRate As Single
-        Get
-            ' The design-mode rate is 1, so the field stays visible in the designer.
-            If Bootstrapper.IsDesignMode Then Return 1
-            Return Term6InvoiceLineID_DLInvoiceLineLK?.VATRate
-        End Get
-    End Property
-    Public ReadOnly Property Term6InvoiceLineID_VATRate_Formatted As String
-        Get
-            Dim Formatted As String = ""
-            ' The rate is written with no unit, rounding or percent sign. For example, a
-            ' Single of 17.5 shows as "17.5", so the stored scale appears exactly as it is.
-            If Not UserGetFormattedValue("Term6InvoiceLineID_VATRate", Formatted) Then Formatted = String.Format("{0}", Term6InvoiceLineID_VATRate)
-            Return Formatted
-        End Get
-    End Property
-    Public ReadOnly Property Term6InvoiceLineID_VATRate_Label As String
-        Get
-            Dim Label As String = ""
-            If Not UserGetLabelDsc("Term6InvoiceLineID_VATRate", Label) Then Label = XperiosLanguage.GetLanguageString("VATRate", "VATRate")
-            Return Label
-        End Get
-    End Property
-    Public ReadOnly Property Term6InvoiceLineID_VATRate_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Term6InvoiceLineID_VATRate")
-                Case TortenixCoreEnums.CheckVisibilityEnum.NoOverideForceHidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.NoOverideForceVisible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.NoCodeNoOverrideProcessCoreCondition
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
-                        'No Overide - So Check for Core Condition...
-                        If Term6InvoiceLineID_VATRate = 0 Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 #End Region
 
 #Region "Term6InvoiceLineID_Cost"
-    <VSEditor("tblDLInvoiceLine", "Cost")>
-    Public ReadOnly Property Term6InvoiceLineID_Cost As Decimal
-        Get
-            If Bootstrapper.IsDesignMode Then Return 1
-            Return Term6InvoiceLineID_DLInvoiceLineLK?.Cost
-        End Get
-    End Property
-    Public ReadOnly Property Term6InvoiceLineID_Cost_Formatted As String
-        Get
-            Dim Formatted As String = ""
-            ' The cost uses culture currency formatting unless a user format is supplied.
-            If Not UserGetFormattedValue("Term6InvoiceLineID_Cost", Formatted) Then Formatted = String.Format("{0:c}", Term6InvoiceLineID_Cost)
-            Return Formatted
-        End Get
-    End Property
-    Public ReadOnly Property Term6InvoiceLineID_Cost_Label As String
-        Get
-            Dim Label As String = ""
-            If Not UserGetLabelDsc("Term6InvoiceLineID_Cost", Label) Then Label = XperiosLanguage.GetLanguageString("Cost", "Cost")
-            Return Label
-        End Get
-    End Property
-    Public ReadOnly Property Term6InvoiceLineID_Cost_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Term6InvoiceLineID_Cost")
-                Case TortenixCoreEnums.CheckVisibilityEnum.NoOverideForceHidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.NoOverideForceVisible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.NoCodeNoOverrideProcessCoreCondition
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
-                        'No Overide - So Check for Core Condition...
-                        If Term6InvoiceLineID_Cost = 0 Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 #End Region
 
 #Region "Term6InvoiceLineID_Subsidy"
-    <VSEditor("tblDLInvoiceLine", "Subsidy")>
-    Public ReadOnly Property Term6InvoiceLineID_Subsidy As System.Nullable(Of System.Guid)
-        Get
-            If Bootstrapper.IsDesignMode Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Return Term6InvoiceLineID_DLInvoiceLineLK?.Subsidy
-        End Get
-    End Property
-    Public ReadOnly Property Term6InvoiceLineID_Subsidy_Label As String
-        Get
-            Dim Label As String = ""
-            If Not UserGetLabelDsc("Term6InvoiceLineID_Subsidy", Label) Then Label = XperiosLanguage.GetLanguageString("Subsidy", "Subsidy")
-            Return Label
-        End Get
-    End Property
-    Public ReadOnly Property Term6InvoiceLineID_Subsidy_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Term6InvoiceLineID_Subsidy")
-                Case TortenixCoreEnums.CheckVisibilityEnum.NoOverideForceHidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.NoOverideForceVisible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.NoCodeNoOverrideProcessCoreCondition
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
-                        'No Overide - So Check for Core Condition...
-                        If Not Term6InvoiceLineID_Subsidy.HasValue Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 #End Region
 
 #Region "Term6InvoiceLineID_SubsidyAmt"
-    <VSEditor("tblDLInvoiceLine", "SubsidyAmt")>
-    Public ReadOnly Property Term6InvoiceLineID_SubsidyAmt As Decimal
-        Get
-            If Bootstrapper.IsDesignMode Then Return 1
-            Return Term6InvoiceLineID_DLInvoiceLineLK?.SubsidyAmt
-        End Get
-    End Property
-    Public ReadOnly Property Term6InvoiceLineID_SubsidyAmt_Formatted As String
-        Get
-            Dim Formatted As String = ""
-            ' The subsidy amount uses the same culture currency format as the other money
-            ' fields. For example, 5 shows as "£5.00" under en-GB.
-            If Not UserGetFormattedValue("Term6InvoiceLineID_SubsidyAmt", Formatted) Then Formatted = String.Format("{0:c}", Term6InvoiceLineID_SubsidyAmt)
-            Return Formatted
-        End Get
-    End Property
-    Public ReadOnly Property Term6InvoiceLineID_SubsidyAmt_Label As String
-        Get
-            Dim Label As String = ""
-            If Not UserGetLabelDsc("Term6InvoiceLineID_SubsidyAmt", Label) Then Label = XperiosLanguage.GetLanguageString("SubsidyAmt", "Subsidy Amt")
-            Return Label
-        End Get
-    End Property
-    Public ReadOnly Property Term6InvoiceLineID_SubsidyAmt_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Term6InvoiceLineID_SubsidyAmt")
-                Case TortenixCoreEnums.CheckVisibilityEnum.NoOverideForceHidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.NoOverideForceVisible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.NoCodeNoOverrideProcessCoreCondition
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
-                        'No Overide - So Check for Core Condition...
-                        If Term6InvoiceLineID_SubsidyAmt = 0 Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 #End Region
 
 #Region "Term6InvoiceLineID_SubsidyTransLineID"
-    <VSEditor("tblDLInvoiceLine", "SubsidyTransLineID")>
-    Public ReadOnly Property Term6InvoiceLineID_SubsidyTransLineID As System.Nullable(Of System.Guid)
-        Get
-            ' The design-mode sample value means no lookup is needed in the designer.
-            If Bootstrapper.IsDesignMode Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
-            ' This reads through the Term6 getter, with the same background-load behaviour as
-            ' the other Term6 fields.
-            Return Term6InvoiceLineID_DLInvoiceLineLK?.SubsidyTransLineID
-        End Get
-    End Property
 #End Region
 
 #End Region

@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class HireViewModel
-    Inherits PupilActivityViewModel
 
     Public ReadOnly Property PupilID_Contact2IncludeInCorrespondence_Label As String
         Get

@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 Imports SkiaSharp
 Partial Public Class HireViewModel
-    Inherits PupilActivityViewModel
 
 #Region "PupilID_DoctorsSurgery"
     ''' <summary>

@@ -8,158 +8,15 @@ Imports Tortenix.Xperios.Shared.ViewModels
 ''' Hires of Equipment and/or Goods. 
 ''' </summary>
 Partial Public Class HireViewModel
-    Inherits PupilActivityViewModel
 
 #Region "DeliveryVATValue"
 
-    ''' <summary>
-    ''' Every field here follows one pattern: a user hook wins, otherwise a built-in default
-    ''' applies. Formatted text is recomputed on each read and reaches the UI only through the
-    ''' change events raised in the setter.
-    ''' </summary>
-    Public ReadOnly Property DeliveryVATValue_Formatted As String
-        Get
-            Dim tmpRet As String = ""
 
 
-            If Not UserGetFormattedValue("DeliveryVATValue", tmpRet) Then
-                ' "c" formats with the current culture's currency. For example, 12.5 gives
-                ' "£12.50" under en-GB. A user-supplied format, when present, takes precedence and
-                ' is returned as is.
-                tmpRet = String.Format("{0:c}", DeliveryVATValue)
-            End If
-
-            Return tmpRet
-        End Get
-    End Property
 
 
-    ''' <summary>
-    ''' Get or set the value of  Delivery/Hire Vat
-    ''' </summary>
-    <VSEditor("tblHire", "DeliveryVATValue")>
-    Public Overloads Property DeliveryVATValue As Decimal
-        Get
-
-            ' Designer placeholder, so bound controls show a value without a loaded record.
-            If Bootstrapper.IsDesignMode Then
-                Return 1D
-            End If
-
-            ' Source order is ItemModel first, then the LKHireViewModel field of the same name,
-            ' then zero. Design mode is tested before both, so the designer never reads either
-            ' source.
-            If ItemModel IsNot Nothing Then
-                ' Return the value directly from the ItemModel
-                Return ItemModel.DeliveryVATValue
-            ElseIf Me.LKHireViewModel IsNot Nothing Then
-                Return Me.LKHireViewModel.GetValue(Of Decimal)("DeliveryVATValue")
-            Else
-                ' Return a default (or initial) value
-                Return 0
-            End If
-        End Get
-        Set(ByVal value As Decimal)
 
 
-            ' Writes only ever reach ItemModel. When the value comes from LKHireViewModel alone,
-            ' assignments are dropped without error and nothing is flagged.
-            If ItemModel IsNot Nothing Then
-                ' Set the value directly to the ItemModel
-
-                Dim oldValue As Decimal = ItemModel.DeliveryVATValue
-
-                ' The old value is read before this call because ChangePropertyValue receives the
-                ' field itself and may overwrite it, and PropertyModified below needs the prior
-                ' value. Change events fire only when this returns True.
-                If ChangePropertyValue(Of Decimal)(ItemModel.DeliveryVATValue, value, "DeliveryVATValue") Then
-                    ' Raise any PropertyChanged events or other UI related stuff here
-
-
-                    Me.RaisePropertyChanged("DeliveryVATValue")
-                    Me.RaisePropertyChanged("DeliveryVATValue_Formatted")
-
-                End If
-
-                ' This block runs even when ChangePropertyValue reports no change. Assigning the
-                ' current value still marks the item and the view model modified, marks the parent
-                ' collection when attached, and logs a PropertyModified entry.
-                ItemModel.MarkAsModified()
-                ' The parent collection is flagged only while this item is attached; a detached
-                ' item marks only itself.
-                If Me.Attached = True Then ParentCollection.Modified = True
-                Modified = True
-                Me.PropertyModified("DeliveryVATValue", oldValue, True)
-            End If
-        End Set
-    End Property
-
-    ''' <summary>
-    ''' Get the field label for Delivery/Hire Vat
-    ''' </summary>
-    Public ReadOnly Property DeliveryVATValue_Label() As String
-        Get
-
-            Dim tmpRet As String = ""
-
-            ' A user label overrides the text. Otherwise the language table entry is used, falling
-            ' back to the English text given here when the table has no entry.
-            If Not UserGetLabelDsc("DeliveryVATValue", tmpRet) Then
-                tmpRet = XperiosLanguage.GetLanguageString("DeliveryVATValue", "Delivery VATValue")
-            End If
-            Return tmpRet
-
-
-        End Get
-    End Property
-
-
-    ''' <summary>
-    ''' Get the field Visibility for Delivery/Hire Vat
-    ''' </summary>
-    Public ReadOnly Property DeliveryVATValue_Visible() As Boolean
-        Get
-            ' User code may force the field hidden or shown, and only the isDefault path applies
-            ' the built-in rule. Any other enum value hides the field.
-            Select Case Me.UserCodeCheckVisibility("DeliveryVATValue")
-                Case TortenixCoreEnums.CheckVisibilityEnum.isInVisible
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.isVisible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.isDefault
-                    ' In Browse mode a zero amount is hidden, while every other view mode shows
-                    ' it. For example, 0 is hidden in Browse and 0.01 is shown.
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Browse Then
-
-                        If Me.DeliveryVATValue = 0 Then
-
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
-
-    ''' <summary>
-    ''' Tooltip for Delivery/Hire Vat
-    ''' </summary>
-    Public ReadOnly Property DeliveryVATValue_ToolTip() As String
-        Get
-            ' This is empty when no user tooltip is defined, because there is no built-in tooltip
-            ' text.
-            Dim tmpRet As String = UserDefinedToolTip("DeliveryVATValue")
-            If tmpRet = "" Then
-                tmpRet = ""
-            End If
-            Return tmpRet
-        End Get
-    End Property
 
 #End Region
 #Region "DepositAmt"
@@ -177,70 +34,7 @@ Partial Public Class HireViewModel
         End Get
     End Property
 
-    ''' <summary>
-    ''' Deposit Paid if any.
-    ''' </summary>
-    Public Overrides Property DepositAmt As Decimal
-        Get
 
-            ' Same source order as DeliveryVATValue: ItemModel, then LKHireViewModel, then zero.
-            If Bootstrapper.IsDesignMode Then
-                Return 1D
-            End If
-
-            If ItemModel IsNot Nothing Then
-                ' Return the value directly from the ItemModel
-                Return ItemModel.DepositAmt
-            ElseIf Me.LKHireViewModel IsNot Nothing Then
-                Return Me.LKHireViewModel.GetValue(Of Decimal)("DepositAmt")
-            Else
-                ' Return a default (or initial) value
-                Return 0
-            End If
-        End Get
-        Set(ByVal value As Decimal)
-
-
-            If ItemModel IsNot Nothing Then
-                ' Set the value directly to the ItemModel
-
-                Dim oldValue As Decimal = ItemModel.DepositAmt
-
-                ' The old value is captured first for the same reason as in DeliveryVATValue.
-                If ChangePropertyValue(Of Decimal)(ItemModel.DepositAmt, value, "DepositAmt") Then
-                    ' Raise any PropertyChanged events or other UI related stuff here
-
-
-                    Me.RaisePropertyChanged("DepositAmt")
-                    Me.RaisePropertyChanged("DepositAmt_Formatted")
-
-                End If
-
-                ' This runs whether or not the value changed, matching DeliveryVATValue.
-                ItemModel.MarkAsModified()
-                If Me.Attached = True Then ParentCollection.Modified = True
-                Modified = True
-                Me.PropertyModified("DepositAmt", oldValue, True)
-            End If
-        End Set
-    End Property
-
-    ''' <summary>
-    ''' Get the field label for Deposit Paid if any.
-    ''' </summary>
-    Public Overrides ReadOnly Property DepositAmt_Label() As String
-        Get
-
-            Dim tmpRet As String = ""
-
-            If Not UserGetLabelDsc("DepositAmt", tmpRet) Then
-                tmpRet = XperiosLanguage.GetLanguageString("DepositAmt", "Deposit Amt")
-            End If
-            Return tmpRet
-
-
-        End Get
-    End Property
 
 
     ''' <summary>
@@ -273,126 +67,15 @@ Partial Public Class HireViewModel
         End Get
     End Property
 
-    ''' <summary>
-    ''' Tooltip for Deposit Paid if any.
-    ''' </summary>
-    Public Overrides ReadOnly Property DepositAmt_ToolTip() As String
-        Get
-            Dim tmpRet As String = UserDefinedToolTip("DepositAmt")
-            If tmpRet = "" Then
-                tmpRet = ""
-            End If
-            Return tmpRet
-        End Get
-    End Property
 
 #End Region
 #Region "DepositRequired"
 
 
-    ''' <summary>
-    ''' Get or set the value of  Deposit Required 
-    ''' </summary>
-    <VSEditor("tblHire", "DepositRequired")>
-    Public Overloads Property DepositRequired As Boolean
-        Get
-
-            ' The designer placeholder here is False, unlike the numeric fields.
-            If Bootstrapper.IsDesignMode Then
-                Return False
-            End If
-
-            If ItemModel IsNot Nothing Then
-                ' Return the value directly from the ItemModel
-                Return ItemModel.DepositRequired
-            ElseIf Me.LKHireViewModel IsNot Nothing Then
-                Return Me.LKHireViewModel.GetValue(Of Boolean)("DepositRequired")
-            Else
-                ' Return a default (or initial) value
-                Return False
-            End If
-        End Get
-        Set(ByVal value As Boolean)
 
 
-            If ItemModel IsNot Nothing Then
-                ' Set the value directly to the ItemModel
-
-                Dim oldValue As Boolean = ItemModel.DepositRequired
-
-                ' DepositRequired has no formatted form, so only its own change event is raised.
-                If ChangePropertyValue(Of Boolean)(ItemModel.DepositRequired, value, "DepositRequired") Then
-                    ' Raise any PropertyChanged events or other UI related stuff here
 
 
-                    Me.RaisePropertyChanged("DepositRequired")
-
-                End If
-
-                ' This runs whether or not the flag changed, like every setter in this class.
-                ItemModel.MarkAsModified()
-                If Me.Attached = True Then ParentCollection.Modified = True
-                Modified = True
-                Me.PropertyModified("DepositRequired", oldValue, True)
-            End If
-        End Set
-    End Property
-
-    ''' <summary>
-    ''' Get the field label for Deposit Required 
-    ''' </summary>
-    Public ReadOnly Property DepositRequired_Label() As String
-        Get
-
-            Dim tmpRet As String = ""
-
-            If Not UserGetLabelDsc("DepositRequired", tmpRet) Then
-                tmpRet = XperiosLanguage.GetLanguageString("DepositRequired", "Deposit Required")
-            End If
-            Return tmpRet
-
-
-        End Get
-    End Property
-
-
-    ''' <summary>
-    ''' Get the field Visibility for Deposit Required 
-    ''' </summary>
-    Public ReadOnly Property DepositRequired_Visible() As Boolean
-        Get
-            Select Case Me.UserCodeCheckVisibility("DepositRequired")
-                Case TortenixCoreEnums.CheckVisibilityEnum.isInVisible
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.isVisible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.isDefault
-                    ' Both branches return True, so by default this flag is shown in every view
-                    ' mode whatever its value. Only user code can hide it.
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Browse Then
-
-                        Return True
-                    Else
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
-
-    ''' <summary>
-    ''' Tooltip for Deposit Required 
-    ''' </summary>
-    Public ReadOnly Property DepositRequired_ToolTip() As String
-        Get
-            Dim tmpRet As String = UserDefinedToolTip("DepositRequired")
-            If tmpRet = "" Then
-                tmpRet = ""
-            End If
-            Return tmpRet
-        End Get
-    End Property
 
 #End Region
 #Region "Discount"
@@ -410,69 +93,7 @@ Partial Public Class HireViewModel
         End Get
     End Property
 
-    ''' <summary>
-    ''' Reducing the amount payable.
-    ''' </summary>
-    Public Overrides Property Discount As Decimal
-        Get
 
-            If Bootstrapper.IsDesignMode Then
-                Return 1D
-            End If
-
-            If ItemModel IsNot Nothing Then
-                ' Return the value directly from the ItemModel
-                Return ItemModel.Discount
-            ElseIf Me.LKHireViewModel IsNot Nothing Then
-                Return Me.LKHireViewModel.GetValue(Of Decimal)("Discount")
-            Else
-                ' Return a default (or initial) value
-                Return 0
-            End If
-        End Get
-        Set(ByVal value As Decimal)
-
-
-            If ItemModel IsNot Nothing Then
-                ' Set the value directly to the ItemModel
-
-                Dim oldValue As Decimal = ItemModel.Discount
-
-                ' The old value is read first because this call may overwrite the field.
-                If ChangePropertyValue(Of Decimal)(ItemModel.Discount, value, "Discount") Then
-                    ' Raise any PropertyChanged events or other UI related stuff here
-
-
-                    Me.RaisePropertyChanged("Discount")
-                    Me.RaisePropertyChanged("Discount_Formatted")
-
-                End If
-
-                ' This runs whether or not the discount changed.
-                ItemModel.MarkAsModified()
-                If Me.Attached = True Then ParentCollection.Modified = True
-                Modified = True
-                Me.PropertyModified("Discount", oldValue, True)
-            End If
-        End Set
-    End Property
-
-    ''' <summary>
-    ''' Get the field label for Reducing the amount payable.
-    ''' </summary>
-    Public Overrides ReadOnly Property Discount_Label() As String
-        Get
-
-            Dim tmpRet As String = ""
-
-            If Not UserGetLabelDsc("Discount", tmpRet) Then
-                tmpRet = XperiosLanguage.GetLanguageString("Discount", "Discount")
-            End If
-            Return tmpRet
-
-
-        End Get
-    End Property
 
 
     ''' <summary>
@@ -504,90 +125,12 @@ Partial Public Class HireViewModel
         End Get
     End Property
 
-    ''' <summary>
-    ''' Tooltip for Reducing the amount payable.
-    ''' </summary>
-    Public Overrides ReadOnly Property Discount_ToolTip() As String
-        Get
-            Dim tmpRet As String = UserDefinedToolTip("Discount")
-            If tmpRet = "" Then
-                tmpRet = ""
-            End If
-            Return tmpRet
-        End Get
-    End Property
 
 #End Region
 #Region "DiscountDsc"
 
 
-    ''' <summary>
-    ''' Get or set the value of  Discount description used.
-    ''' </summary>
-    Public Overrides Property DiscountDsc As String
-        Get
 
-            If Bootstrapper.IsDesignMode Then
-                Return "(DiscountDsc Value)"
-            End If
-
-            ' Same source order as the numeric fields, except the final fallback is Nothing rather
-            ' than an empty string.
-            If ItemModel IsNot Nothing Then
-                ' Return the value directly from the ItemModel
-                Return ItemModel.DiscountDsc
-            ElseIf Me.LKHireViewModel IsNot Nothing Then
-                Return Me.LKHireViewModel.GetValue(Of String)("DiscountDsc")
-            Else
-                ' Return a default (or initial) value
-                Return Nothing
-            End If
-        End Get
-        Set(ByVal value As String)
-
-            ' A Nothing assignment is ignored, so the description cannot be set back to Nothing
-            ' through this property. Assign an empty string to clear it.
-            If value Is Nothing Then Exit Property
-
-            If ItemModel IsNot Nothing Then
-                ' Set the value directly to the ItemModel
-
-                Dim oldValue As String = ItemModel.DiscountDsc
-
-                If ChangePropertyValue(Of String)(ItemModel.DiscountDsc, value, "DiscountDsc") Then
-                    ' Raise any PropertyChanged events or other UI related stuff here
-
-
-                    Me.RaisePropertyChanged("DiscountDsc")
-
-                End If
-
-                ' Reached only after a non-Nothing value passes the guard above. An unchanged
-                ' string still flags the record.
-                ItemModel.MarkAsModified()
-                If Me.Attached = True Then ParentCollection.Modified = True
-                Modified = True
-                Me.PropertyModified("DiscountDsc", oldValue, True)
-            End If
-        End Set
-    End Property
-
-    ''' <summary>
-    ''' Get the field label for Discount description used.
-    ''' </summary>
-    Public Overrides ReadOnly Property DiscountDsc_Label() As String
-        Get
-
-            Dim tmpRet As String = ""
-
-            If Not UserGetLabelDsc("DiscountDsc", tmpRet) Then
-                tmpRet = XperiosLanguage.GetLanguageString("DiscountDsc", "Discount")
-            End If
-            Return tmpRet
-
-
-        End Get
-    End Property
 
 
     ''' <summary>
@@ -622,18 +165,6 @@ Partial Public Class HireViewModel
         End Get
     End Property
 
-    ''' <summary>
-    ''' Tooltip for Discount description used.
-    ''' </summary>
-    Public Overrides ReadOnly Property DiscountDsc_ToolTip() As String
-        Get
-            Dim tmpRet As String = UserDefinedToolTip("DiscountDsc")
-            If tmpRet = "" Then
-                tmpRet = ""
-            End If
-            Return tmpRet
-        End Get
-    End Property
 
 #End Region
 #Region "Fee"
@@ -651,69 +182,7 @@ Partial Public Class HireViewModel
         End Get
     End Property
 
-    ''' <summary>
-    ''' Charge for hire or service.
-    ''' </summary>
-    Public Overrides Property Fee As Decimal
-        Get
 
-            If Bootstrapper.IsDesignMode Then
-                Return 1D
-            End If
-
-            If ItemModel IsNot Nothing Then
-                ' Return the value directly from the ItemModel
-                Return ItemModel.Fee
-            ElseIf Me.LKHireViewModel IsNot Nothing Then
-                Return Me.LKHireViewModel.GetValue(Of Decimal)("Fee")
-            Else
-                ' Return a default (or initial) value
-                Return 0
-            End If
-        End Get
-        Set(ByVal value As Decimal)
-
-
-            If ItemModel IsNot Nothing Then
-                ' Set the value directly to the ItemModel
-
-                Dim oldValue As Decimal = ItemModel.Fee
-
-                ' The old fee is read first because this call may overwrite the field.
-                If ChangePropertyValue(Of Decimal)(ItemModel.Fee, value, "Fee") Then
-                    ' Raise any PropertyChanged events or other UI related stuff here
-
-
-                    Me.RaisePropertyChanged("Fee")
-                    Me.RaisePropertyChanged("Fee_Formatted")
-
-                End If
-
-                ' This runs whether or not the fee changed.
-                ItemModel.MarkAsModified()
-                If Me.Attached = True Then ParentCollection.Modified = True
-                Modified = True
-                Me.PropertyModified("Fee", oldValue, True)
-            End If
-        End Set
-    End Property
-
-    ''' <summary>
-    ''' Get the field label for Charge for hire or service.
-    ''' </summary>
-    Public Overrides ReadOnly Property Fee_Label() As String
-        Get
-
-            Dim tmpRet As String = ""
-
-            If Not UserGetLabelDsc("Fee", tmpRet) Then
-                tmpRet = XperiosLanguage.GetLanguageString("Fee", "Fee")
-            End If
-            Return tmpRet
-
-
-        End Get
-    End Property
 
 
     ''' <summary>
@@ -745,18 +214,6 @@ Partial Public Class HireViewModel
         End Get
     End Property
 
-    ''' <summary>
-    ''' Tooltip for Charge for hire or service.
-    ''' </summary>
-    Public Overrides ReadOnly Property Fee_ToolTip() As String
-        Get
-            Dim tmpRet As String = UserDefinedToolTip("Fee")
-            If tmpRet = "" Then
-                tmpRet = ""
-            End If
-            Return tmpRet
-        End Get
-    End Property
 
 #End Region
 #Region "FinishDate"
@@ -780,82 +237,7 @@ Partial Public Class HireViewModel
         End Get
     End Property
 
-    ''' <summary>
-    ''' Get or set the value of  End Date
-    ''' </summary>
-    Public Overrides Property FinishDate As System.Nullable(Of Date)
-        Get
 
-            ' Designer placeholder; the real sources are never read in design mode.
-            If Bootstrapper.IsDesignMode Then
-                Return CDate("01-Jan-2000")
-            End If
-
-            If ItemModel IsNot Nothing Then
-                ' Return the value directly from the ItemModel
-                If ItemModel.FinishDate.HasValue Then
-                    ' A missing date is returned as Nothing. The LKHireViewModel path below reads
-                    ' a nullable field, so it can also yield Nothing.
-                    Return ItemModel.FinishDate
-
-                Else
-                    Return Nothing
-                End If
-
-            ElseIf Me.LKHireViewModel IsNot Nothing Then
-                Return Me.LKHireViewModel.GetValue(Of Nullable(Of DateTime))("FinishDate")
-            Else
-                ' Return a default (or initial) value
-                Return Nothing
-            End If
-        End Get
-        Set(ByVal value As System.Nullable(Of Date))
-
-
-            If ItemModel IsNot Nothing Then
-                ' Set the value directly to the ItemModel
-
-                Dim oldValue As System.Nullable(Of Date) = ItemModel.FinishDate
-
-                ' Nullable comparison here treats Nothing and a date as different values, so
-                ' clearing a set date counts as a change.
-                If ChangePropertyValue(Of System.Nullable(Of Date))(ItemModel.FinishDate, value, "FinishDate") Then
-                    ' Raise any PropertyChanged events or other UI related stuff here
-
-
-                    Me.RaisePropertyChanged("FinishDate")
-                    Me.RaisePropertyChanged("FinishDate_Formatted")
-                    ' Visibility in Browse mode depends on whether a date is set, so it is
-                    ' refreshed here. Setting or clearing the date can show or hide the field.
-                    Me.RaisePropertyChanged("FinishDate_Visible")
-
-                End If
-
-                ' This runs whether or not the date changed.
-                ItemModel.MarkAsModified()
-                If Me.Attached = True Then ParentCollection.Modified = True
-                Modified = True
-                Me.PropertyModified("FinishDate", oldValue, True)
-            End If
-        End Set
-    End Property
-
-    ''' <summary>
-    ''' Get the field label for End Date
-    ''' </summary>
-    Public Overrides ReadOnly Property FinishDate_Label() As String
-        Get
-
-            Dim tmpRet As String = ""
-
-            If Not UserGetLabelDsc("FinishDate", tmpRet) Then
-                tmpRet = XperiosLanguage.GetLanguageString("FinishDate", "Finish Date")
-            End If
-            Return tmpRet
-
-
-        End Get
-    End Property
 
     '''  <summary>
     '''  Include FinishDate field in record?
@@ -917,18 +299,6 @@ Partial Public Class HireViewModel
         End Get
     End Property
 
-    ''' <summary>
-    ''' Tooltip for End Date
-    ''' </summary>
-    Public Overrides ReadOnly Property FinishDate_ToolTip() As String
-        Get
-            Dim tmpRet As String = UserDefinedToolTip("FinishDate")
-            If tmpRet = "" Then
-                tmpRet = ""
-            End If
-            Return tmpRet
-        End Get
-    End Property
 
 #End Region
 #Region "GoodsValue"

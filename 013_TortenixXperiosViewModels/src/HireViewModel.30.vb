@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.DatabaseNames
 Imports Tortenix.Xperios.Models
 
 Partial Public Class HireViewModel
-    Inherits PupilActivityViewModel
 
     ''' <summary>
     ''' Each field comes as a value read from its lookup record, a _Label and a _Visible rule. The

@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Localisation
 
 Partial Public Class HireViewModel
-    Inherits PupilActivityViewModel
 
 
     ''' <summary>

@@ -6,345 +6,32 @@ Imports Tortenix.Xperios.Shared.ViewModels.GlobalModule
 Imports Tortenix.Core
 
 Partial Public Class HireViewModel
-    Inherits Tortenix.Xperios.ViewModels.PupilActivityViewModel
-
-    ''' <summary>
-    ''' Read-only view of the hire this record was transferred from. Every value is read through
-    ''' TransferedFrom_HireLK, and each field comes with a label, a visibility flag and, for dates
-    ''' and numbers, formatted text. None of these properties has a setter, so nothing here writes
-    ''' back to that hire.
-    ''' </summary>
-    <VSEditor("tblHire", "ResourceType")>
-    Public ReadOnly Property TransferedFrom_ResourceType() As Guid? 
-                Get
-                    ' In the designer no hire record is loaded, so a fixed sample is returned. The
-                    ' sample is not Nothing, so the Visible rule below shows the field in browse
-                    ' mode at design time.
-                    If Bootstrapper.IsDesignMode Then
-                        Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-                    Else
-                        ' The null-conditional gives Nothing when no transferred-from hire is
-                        ' linked. The browse-mode rule in TransferedFrom_ResourceType_Visible then
-                        ' hides the field.
-                        Return Me.TransferedFrom_HireLK?.ResourceType 
-                    End If
-                End Get
-             End Property
-
-                Public ReadOnly Property TransferedFrom_ResourceType_Label As String
-                   Get
-                      Dim txt As String = ""
-                      ' A per-user label from UserGetLabelDsc wins. The shared translation is used
-                      ' only when that call returns False. The translation key is the plain column
-                      ' name without the TransferedFrom_ prefix, so this label shares its
-                      ' translation with the ordinary hire field of the same name. The second
-                      ' argument is the fallback text.
-                      If UserGetLabelDsc("TransferedFrom_ResourceType", txt) = False Then
-                      txt = XperiosLanguage.GetLanguageString("ResourceType","Resource Type")
-                      End If
-                      Return txt
-                   End Get
-                End Property
-
-        Public ReadOnly Property TransferedFrom_ResourceType_Visible As Boolean
-            Get
-              ' An explicit Visible or Invisible from user code decides outright. Any other result
-              ' falls to the default rule: in browse mode an empty value is hidden, and in every
-              ' other view mode the field is shown even when empty. The same rule repeats for
-              ' every field below, and only the emptiness test changes.
-              Select Case UserCodeCheckVisibility("TransferedFrom_ResourceType")
-              Case TortenixCoreEnums.CheckVisibilityEnum.Invisible
-                  Return False
-               Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                  Return True
-               Case Else
-                  If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Browse Then
-              If Me.TransferedFrom_ResourceType Is Nothing Then
-                  Return False
-              Else
-                  Return True
-              End If
-            Else
-               Return True
-            End If
-         End Select
-   
-            End Get
-        End Property
 
 
-    <VSEditor("tblHire", "Quantity")>
-    Public ReadOnly Property TransferedFrom_Quantity() As Integer 
-                Get
-                    ' The sample 1 is nonzero, so the zero test in TransferedFrom_Quantity_Visible
-                    ' shows the field at design time.
-                    If Bootstrapper.IsDesignMode Then
-                        Return 1
-                    Else
-                        Return Me.TransferedFrom_HireLK?.Quantity 
-                    End If
-                End Get
-             End Property
-
-                Public ReadOnly Property TransferedFrom_Quantity_Label As String
-                   Get
-                      Dim txt As String = ""
-                      If UserGetLabelDsc("TransferedFrom_Quantity", txt) = False Then
-                      txt = XperiosLanguage.GetLanguageString("Quantity","Quantity")
-                      End If
-                      Return txt
-                   End Get
-                End Property
-
-        Public ReadOnly Property TransferedFrom_Quantity_Visible As Boolean
-            Get
-              Select Case UserCodeCheckVisibility("TransferedFrom_Quantity")
-              Case TortenixCoreEnums.CheckVisibilityEnum.Invisible
-                  Return False
-               Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                  Return True
-               Case Else
-                  If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Browse Then
-              ' A quantity of 0 counts as empty, so a real zero quantity is hidden in browse mode
-              ' just like a missing one. For example, 0 is hidden and 1 is shown.
-              If Me.TransferedFrom_Quantity = 0 Then
-                  Return False
-              Else
-                  Return True
-              End If
-            Else
-               Return True
-            End If
-         End Select
-   
-            End Get
-        End Property
 
 
-    <VSEditor("tblHire", "Booker")>
-    Public ReadOnly Property TransferedFrom_Booker() As Guid? 
-                Get
-                    If Bootstrapper.IsDesignMode Then
-                        Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-                    Else
-                        Return Me.TransferedFrom_HireLK?.Booker 
-                    End If
-                End Get
-             End Property
-
-                Public ReadOnly Property TransferedFrom_Booker_Label As String
-                   Get
-                      Dim txt As String = ""
-                      If UserGetLabelDsc("TransferedFrom_Booker", txt) = False Then
-                      txt = XperiosLanguage.GetLanguageString("Booker","Booker")
-                      End If
-                      Return txt
-                   End Get
-                End Property
-
-        Public ReadOnly Property TransferedFrom_Booker_Visible As Boolean
-            Get
-              Select Case UserCodeCheckVisibility("TransferedFrom_Booker")
-              Case TortenixCoreEnums.CheckVisibilityEnum.Invisible
-                  Return False
-               Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                  Return True
-               Case Else
-                  If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Browse Then
-              If Me.TransferedFrom_Booker Is Nothing Then
-                  Return False
-              Else
-                  Return True
-              End If
-            Else
-               Return True
-            End If
-         End Select
-   
-            End Get
-        End Property
 
 
-    <VSEditor("tblHire", "Debtor")>
-    Public ReadOnly Property TransferedFrom_Debtor() As Guid? 
-                Get
-                    If Bootstrapper.IsDesignMode Then
-                        Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-                    Else
-                        Return Me.TransferedFrom_HireLK?.Debtor 
-                    End If
-                End Get
-             End Property
-
-                Public ReadOnly Property TransferedFrom_Debtor_Label As String
-                   Get
-                      Dim txt As String = ""
-                      If UserGetLabelDsc("TransferedFrom_Debtor", txt) = False Then
-                      txt = XperiosLanguage.GetLanguageString("Debtor","Debtor")
-                      End If
-                      Return txt
-                   End Get
-                End Property
-
-        Public ReadOnly Property TransferedFrom_Debtor_Visible As Boolean
-            Get
-              Select Case UserCodeCheckVisibility("TransferedFrom_Debtor")
-              Case TortenixCoreEnums.CheckVisibilityEnum.Invisible
-                  Return False
-               Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                  Return True
-               Case Else
-                  If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Browse Then
-              If Me.TransferedFrom_Debtor Is Nothing Then
-                  Return False
-              Else
-                  Return True
-              End If
-            Else
-               Return True
-            End If
-         End Select
-   
-            End Get
-        End Property
 
 
-    <VSEditor("tblHire", "LeaveRequestNotificationDate")>
-    Public ReadOnly Property TransferedFrom_LeaveRequestNotificationDate() As DateTime? 
-                Get
-                    If Bootstrapper.IsDesignMode Then
-                        Return DateTime.Parse("01-Jan-2000")
-                    Else
-                        Return Me.TransferedFrom_HireLK?.LeaveRequestNotificationDate 
-                    End If
-                End Get
-             End Property
-
-                Public ReadOnly Property TransferedFrom_LeaveRequestNotificationDate_Formatted As String
-                   Get
-                      Dim txt As String = ""
-                      ' A user formatter that returns True supplies the text unchanged, and the
-                      ' default date format below is skipped.
-                      If UserGetFormattedValue("TransferedFrom_LeaveRequestNotificationDate", txt) = False Then
-                      ' "Is Nothing = False" means IsNot Nothing, because Is binds before =. A
-                      ' missing date leaves the text as "". The date follows CurrentUICulture with
-                      ' a two-digit year, so 1 January 2000 shows as "01-Jan-00" under an English
-                      ' UI culture, and the month name changes with the UI language.
-                      If Me.TransferedFrom_LeaveRequestNotificationDate Is Nothing = False Then txt = String.Format(System.Threading.Thread.CurrentThread.CurrentUICulture, "{0:dd-MMM-yy}",Me.TransferedFrom_LeaveRequestNotificationDate)
-                      End If
-                      Return txt
-                   End Get
-                End Property
-                Public ReadOnly Property TransferedFrom_LeaveRequestNotificationDate_Label As String
-                   Get
-                      Dim txt As String = ""
-                      If UserGetLabelDsc("TransferedFrom_LeaveRequestNotificationDate", txt) = False Then
-                      ' The fallback label here is "Notification", not a spaced form of the column
-                      ' name, so the key and the default text differ for this field.
-                      txt = XperiosLanguage.GetLanguageString("LeaveRequestNotificationDate","Notification")
-                      End If
-                      Return txt
-                   End Get
-                End Property
-
-        Public ReadOnly Property TransferedFrom_LeaveRequestNotificationDate_Visible As Boolean
-            Get
-              Select Case UserCodeCheckVisibility("TransferedFrom_LeaveRequestNotificationDate")
-              Case TortenixCoreEnums.CheckVisibilityEnum.Invisible
-                  Return False
-               Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                  Return True
-               Case Else
-                  If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Browse Then
-              If Me.TransferedFrom_LeaveRequestNotificationDate Is Nothing Then
-                  Return False
-              Else
-                  Return True
-              End If
-            Else
-               Return True
-            End If
-         End Select
-   
-            End Get
-        End Property
 
 
-    <VSEditor("tblHire", "LeaveRequestDate")>
-    Public ReadOnly Property TransferedFrom_LeaveRequestDate() As DateTime? 
-                Get
-                    If Bootstrapper.IsDesignMode Then
-                        Return DateTime.Parse("01-Jan-2000")
-                    Else
-                        Return Me.TransferedFrom_HireLK?.LeaveRequestDate 
-                    End If
-                End Get
-             End Property
-
-                Public ReadOnly Property TransferedFrom_LeaveRequestDate_Formatted As String
-                   Get
-                      Dim txt As String = ""
-                      If UserGetFormattedValue("TransferedFrom_LeaveRequestDate", txt) = False Then
-                      ' Same rule as the notification date: no text when the date is missing,
-                      ' dd-MMM-yy in the UI culture otherwise.
-                      If Me.TransferedFrom_LeaveRequestDate Is Nothing = False Then txt = String.Format(System.Threading.Thread.CurrentThread.CurrentUICulture, "{0:dd-MMM-yy}",Me.TransferedFrom_LeaveRequestDate)
-                      End If
-                      Return txt
-                   End Get
-                End Property
-                Public ReadOnly Property TransferedFrom_LeaveRequestDate_Label As String
-                   Get
-                      Dim txt As String = ""
-                      If UserGetLabelDsc("TransferedFrom_LeaveRequestDate", txt) = False Then
-                      txt = XperiosLanguage.GetLanguageString("LeaveRequestDate","Leave Request Date")
-                      End If
-                      Return txt
-                   End Get
-                End Property
-
-        Public ReadOnly Property TransferedFrom_LeaveRequestDate_Visible As Boolean
-            Get
-              Select Case UserCodeCheckVisibility("TransferedFrom_LeaveRequestDate")
-              Case TortenixCoreEnums.CheckVisibilityEnum.Invisible
-                  Return False
-               Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                  Return True
-               Case Else
-                  If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Browse Then
-              If Me.TransferedFrom_LeaveRequestDate Is Nothing Then
-                  Return False
-              Else
-                  Return True
-              End If
-            Else
-               Return True
-            End If
-         End Select
-   
-            End Get
-        End Property
 
 
-    <VSEditor("tblHire", "LeaveRequestInfo", MaxLength:=1000)>
-    Public ReadOnly Property TransferedFrom_LeaveRequestInfo() As String 
-                Get
-                    If Bootstrapper.IsDesignMode Then
-                        Return "(LeaveRequestInfo Value)"
-                    Else
-                        Return Me.TransferedFrom_HireLK?.LeaveRequestInfo 
-                    End If
-                End Get
-             End Property
 
-                Public ReadOnly Property TransferedFrom_LeaveRequestInfo_Label As String
-                   Get
-                      Dim txt As String = ""
-                      If UserGetLabelDsc("TransferedFrom_LeaveRequestInfo", txt) = False Then
-                      txt = XperiosLanguage.GetLanguageString("LeaveRequestInfo","Leave Request Info")
-                      End If
-                      Return txt
-                   End Get
-                End Property
+
+
+
+
+
+
+
+
+
+
+
+
+
 
         Public ReadOnly Property TransferedFrom_LeaveRequestInfo_Visible As Boolean
             Get
@@ -460,48 +147,8 @@ Partial Public Class HireViewModel
         End Property
 
 
-    <VSEditor("tblHire", "VATCode")>
-    Public ReadOnly Property TransferedFrom_VATCode() As Guid? 
-                Get
-                    If Bootstrapper.IsDesignMode Then
-                        Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-                    Else
-                        Return Me.TransferedFrom_HireLK?.VATCode 
-                    End If
-                End Get
-             End Property
 
-                Public ReadOnly Property TransferedFrom_VATCode_Label As String
-                   Get
-                      Dim txt As String = ""
-                      If UserGetLabelDsc("TransferedFrom_VATCode", txt) = False Then
-                      txt = XperiosLanguage.GetLanguageString("VATCode","VATCode")
-                      End If
-                      Return txt
-                   End Get
-                End Property
 
-        Public ReadOnly Property TransferedFrom_VATCode_Visible As Boolean
-            Get
-              Select Case UserCodeCheckVisibility("TransferedFrom_VATCode")
-              Case TortenixCoreEnums.CheckVisibilityEnum.Invisible
-                  Return False
-               Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                  Return True
-               Case Else
-                  If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Browse Then
-              If Me.TransferedFrom_VATCode Is Nothing Then
-                  Return False
-              Else
-                  Return True
-              End If
-            Else
-               Return True
-            End If
-         End Select
-   
-            End Get
-        End Property
 
 
     <VSEditor("tblHire", "VATRate")>

@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class HireViewModel
-    Inherits PupilActivityViewModel
 
     ''' <summary>
     ''' Each service-type detail below follows one pattern. The value is read from

@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class HireViewModel
-    Inherits PupilActivityViewModel
 
 #Region " ServiceTypeApplication "
 

@@ -3,7 +3,7 @@ Imports Tortenix.Xperios.Core
 ''' <summary>
 ''' Represents view-model extensions for table tblServiceType.
 ''' </summary>
-Partial Public Class HireViewModel : Inherits PupilActivityViewModel
+Partial Public Class HireViewModel
 
     <VSEditor("tblServiceType", "TeacherActivityType")>
     Public ReadOnly Property ServiceType_TeacherActivityType As Guid?

@@ -7,7 +7,6 @@ Imports Tortenix.Xperios.Models
 Imports VelneNor.SDK
 
 Partial Public Class HireViewModel
-    Inherits PupilActivityViewModel
 
 #Region "View Pages"
     Public Property SchoolContactViewModel As ContactViewModel

@@ -5,18 +5,11 @@ Imports Tortenix.Xperios.Models
 ''' Hire record screen; each sub-tab load returns a ServerReplyContext and reports its own load
 ''' failures.
 ''' </summary>
-Public Class HireViewModel
-    Inherits PupilActivityViewModel
+Public Partial Class HireViewModel
 #Region "Properties"
 
 #End Region
 
-    Protected Overrides Async Function AfterUpdateUserCodeAsync() As Task(Of ServerReplyContext)
-        ' Archive is set before the base call runs, and is true exactly when the status has no
-        ' child service.
-        Me.Archive = (Me.LKStatusTypeViewModel.ChildServiceRef Is Nothing)
-        Return Await MyBase.AfterUpdateUserCodeAsync()
-    End Function
 
 
 #Region "SubTabs"
@@ -33,9 +26,6 @@ Public Class HireViewModel
         Await ParentCollection.ResourceAssignmentViewModelCollection.UpdateListAsync(DataEnums.ObjectStateActionEnum.Read)
 
         Return Await MyBase.AfterUpdateUserCodeAsync()
-    End Function
-    Protected Overrides Async Function LoadAssignmentsAsync() As Task(Of ServerReplyContext)
-        Return Await ParentCollection.LoadAssignmentsAsync(HireID)
     End Function
     Protected Overrides Async Function LoadEvidenceAsync() As Task(Of ServerReplyContext)
         Dim oServerReplyContext As New ServerReplyContext
@@ -72,23 +62,6 @@ Public Class HireViewModel
         Return oServerReplyContext
     End Function
 
-    Protected Overrides Async Function LoadTeacherContactAsync() As Task(Of ServerReplyContext)
-        Dim oServerReplyContext As New ServerReplyContext
-
-        ' With no TeacherID nothing is loaded and a new ServerReplyContext is returned; a
-        ' failed lookup keeps the view model, so it is not retried.
-        If m_TeacherContactViewModel Is Nothing AndAlso TeacherID IsNot Nothing Then
-            m_TeacherContactViewModel = New ContactViewModel(RootViewModel, Me, True) With {.ID = TeacherID.Value}
-            oServerReplyContext = Await m_TeacherContactViewModel.GetLookupItemAsync()
-
-            If oServerReplyContext.Success Then
-                RaisePropertyChanged("TeacherContactViewModel")
-            Else
-                BaseViewModel.DisplayErrorMessage("LoadAsync Teacher Contact Lookup", oServerReplyContext.ErrorContext, True, Nothing)
-            End If
-        End If
-        Return oServerReplyContext
-    End Function
 
 
 End Class

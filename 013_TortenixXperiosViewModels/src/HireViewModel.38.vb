@@ -9,7 +9,6 @@ Imports Tortenix.Xperios.Models
 ''' </summary>
 ''' ----------------------------------------------------------------------------
 Partial Public Class HireViewModel
-    Inherits PupilActivityViewModel
 
 #Region "Private Methods"
 

@@ -7,56 +7,7 @@ Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class HireViewModel
 
-	Inherits PupilActivityViewModel
 
-	''' <summary>
-	''' Every value property here reads in the same order: fixed values in design mode without
-	''' touching any model, then ItemModel, then LKHireViewModel, otherwise Nothing.
-	''' </summary>
-	Public Overrides Property LeaveReason As Guid?
-		Get
-			If Bootstrapper.IsDesignMode Then
-				Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-			ElseIf ItemModel IsNot Nothing Then
-				If ItemModel.LeaveReason.HasValue Then
-					Return ItemModel.LeaveReason
-				Else
-					Return Nothing
-				End If
-			ElseIf Me.LKHireViewModel IsNot Nothing Then
-				Return Me.LKHireViewModel.GetValue(Of Guid?)("LeaveReason")
-			Else
-				Return Nothing
-			End If
-		End Get
-		Set(value As Guid?)
-			' Without an ItemModel the assignment is dropped, even when the getter is reading
-			' through LKHireViewModel. A value shown from that source cannot be edited here.
-			If ItemModel IsNot Nothing Then
-				' Read before ChangePropertyValue, so PropertyModified receives the value from
-				' before the assignment.
-				Dim oldValue As Guid? = ItemModel.LeaveReason
-				If ChangePropertyValue(ItemModel.LeaveReason, value, "LeaveReason") Then
-					' Auto visibility depends on whether a value is set, so LeaveReason_Visible is
-					' refreshed with it. LeaveReason_LeaveReasonLK is raised so bindings to it
-					' re-read as well.
-					RaisePropertyChanged("LeaveReason")
-					RaisePropertyChanged("LeaveReason_Visible")
-					RaisePropertyChanged("LeaveReason_LeaveReasonLK")
-				End If
-				' These steps run even when ChangePropertyValue reports no change. Assigning the
-				' current value still marks the item, this view model and an attached parent
-				' collection as modified, and still calls PropertyModified. Only the notifications
-				' above depend on a real change.
-				ItemModel.MarkAsModified()
-				If Me.Attached Then
-					ParentCollection.Modified = True
-				End If
-				Me.Modified = True
-				Me.PropertyModified("LeaveReason", oldValue, True)
-			End If
-		End Set
-	End Property
 
 	Public Overrides ReadOnly Property LeaveReason_Label As String
 		Get

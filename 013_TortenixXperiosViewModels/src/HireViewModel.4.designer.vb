@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.Client
 Imports Tortenix.Xperios.Core
 
 Partial Public Class HireViewModel
-   Inherits PupilActivityViewModel
 
 
 #Region "Fields"

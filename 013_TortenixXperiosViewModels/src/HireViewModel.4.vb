@@ -594,18 +594,4 @@ Partial Public Class HireViewModel
             Return _temp
         End Get
     End Property
-    '/---------------Term4InvoiceLineID (Start)---------------/
-    Public Overrides ReadOnly Property Term4InvoiceLineID() As Guid?
-        Get
-            If (Bootstrapper.IsDesignMode) Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            If (ItemModel IsNot Nothing) Then
-                If (ItemModel.Term4InvoiceLineID.HasValue) Then
-                    Return ItemModel.Term4InvoiceLineID
-                Else
-                    Return Nothing
-                End If
-            End If
-            If (LKHireViewModel IsNot Nothing) Then Return LKHireViewModel.GetValue(Of Guid?)(NameOf(Term4InvoiceLineID))
-        End Get
-    End Property
 End Class

@@ -1,20 +1,9 @@
 Imports Tortenix.Xperios.Models
 
 Partial Public Class HireViewModel
-    Inherits PupilActivityViewModel
 
     Private m_TuitionApplicantViewModel As TuitionApplicantViewModel
-    Public ReadOnly Property ShowTuitionApplicant As Boolean
-        Get
-            Return TuitionApplicantViewModel IsNot Nothing
-        End Get
-    End Property
 
-    Public ReadOnly Property TuitionApplicantViewModel As TuitionApplicantViewModel
-        Get
-            Return Me.m_TuitionApplicantViewModel
-        End Get
-    End Property
 
     ''' <summary>
     ''' Returns the earliest start date that tuition should start on, -2 months

@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Client
 Imports Tortenix.Xperios.Core
 
 Partial Public Class HireViewModel
-    Inherits PupilActivityViewModel
 
 #Region "Constructors"
 
@@ -26,66 +25,8 @@ Partial Public Class HireViewModel
         End Get
     End Property
 
-    Public Overrides Property DeliveryAmt As Decimal
-        Get
-            ' Designer previews get a fixed sample value and never touch ItemModel or
-            ' LKHireViewModel.
-            If Bootstrapper.IsDesignMode Then Return 1
-            ' Reads prefer the loaded ItemModel, then look the value up on LKHireViewModel by
-            ' property name. With neither present, Nothing gives 0 for a Decimal.
-            If ItemModel IsNot Nothing Then
-                Return ItemModel.DeliveryAmt
-            ElseIf LKHireViewModel IsNot Nothing Then
-                Return LKHireViewModel.GetValue(Of Decimal)(NameOf(DeliveryAmt))
-            Else : Return Nothing : End If
-        End Get
-        Set(value As Decimal)
-            ' With no ItemModel the assignment is dropped silently. A value shown from
-            ' LKHireViewModel cannot be written back through this setter.
-            If ItemModel Is Nothing = False Then
-                ' This is read before ChangePropertyValue so that PropertyModified receives the
-                ' value as it was before this assignment.
-                Dim oldvalue As Decimal = ItemModel.DeliveryAmt
-                If ChangePropertyValue(ItemModel.DeliveryAmt, value, NameOf(DeliveryAmt)) Then
-                    RaisePropertyChanged(NameOf(DeliveryAmt))
-                    ' The formatted text is derived from the amount, so it has to be raised
-                    ' alongside the amount or bound text keeps showing the old figure.
-                    RaisePropertyChanged(NameOf(DeliveryAmt_Formatted))
-                End If
-                ' This runs whether or not ChangePropertyValue reported a change. Assigning the
-                ' value the property already holds still marks the item, its parent collection and
-                ' this view model as modified, and still calls PropertyModified. Only the change
-                ' notifications above depend on the result.
-                ItemModel.MarkAsModified()
-                ' DirectCast throws InvalidCastException if an attached item's ParentCollection is
-                ' not a ListBaseViewModelCollection(Of IPupilActivityViewModel).
-                If Attached = True Then DirectCast(ParentCollection, ListBaseViewModelCollection(Of IPupilActivityViewModel)).Modified = True
-                Modified = True
-                PropertyModified(NameOf(DeliveryAmt), oldvalue, True)
 
-            End If
-        End Set
-    End Property
 
-    Public Overrides ReadOnly Property DeliveryAmt_Label As String
-        Get
-            Dim label As String = ""
-            ' UserGetLabelDsc returns True when the user has overridden the caption and is
-            ' expected to fill label then. Otherwise the language table is asked, with the given
-            ' English text as fallback.
-            If UserGetLabelDsc(NameOf(DeliveryAmt), label) = False Then label = XperiosLanguage.GetLanguageString(NameOf(DeliveryAmt), "Delivery Amt")
-            Return label
-        End Get
-
-    End Property
-
-    Public Overrides ReadOnly Property DeliveryAmt_ToolTip() As String
-        Get
-            Dim ToolTip As String = UserDefinedToolTip(NameOf(DeliveryAmt))
-            If ToolTip = "" Then ToolTip = XperiosLanguage.GetLanguageString(NameOf(DeliveryAmt) & "_ToolTip", "Enter Delivery Amt")
-            Return ToolTip
-        End Get
-    End Property
 
     <VSEditor("tblHire", "DeliveryOffered")>
     Public Property DeliveryOffered As Boolean
@@ -651,20 +592,6 @@ Partial Public Class HireViewModel
         End Get
     End Property
 
-    ''' <summary>
-    ''' This is read-only here. The view cannot change GoodsValue, so none of the modified flags set
-    ''' by the other properties are ever raised for it.
-    ''' </summary>
-    Public Overrides ReadOnly Property GoodsValue As Decimal
-        Get
-            If Bootstrapper.IsDesignMode Then Return 1
-            If ItemModel IsNot Nothing Then
-                Return ItemModel.GoodsValue
-            ElseIf LKHireViewModel IsNot Nothing Then
-                Return LKHireViewModel.GetValue(Of Decimal)(NameOf(GoodsValue))
-            Else : Return Nothing : End If
-        End Get
-    End Property
 
 #End Region
 

@@ -10,478 +10,59 @@ Imports Tortenix.Xperios.Models
 #End Region
 
 Partial Public Class HireViewModel
-    Inherits PupilActivityViewModel
 
 #Region " Invoice Line - Bursary 1 "
 
 #Region " Invoice Line - Bursary 1 - Amount "
 
-    ''' <summary> Only Used for User Code </summary>
-    <VSEditor("tblDLInvoiceLine", "Bursary1Amt")>
-    Public ReadOnly Property Term1InvoiceLineID_Bursary1Amt As Decimal
-        Get
-            ' In design mode this returns 1 without reading the invoice line. The Update-mode
-            ' rule in the _Visible property therefore keeps the field shown.
-            If Bootstrapper.IsDesignMode Then Return 1D
 
-            ' The ?. makes this a Nullable(Of Decimal), which is narrowed to Decimal on
-            ' return. That implicit narrowing compiles only with Option Strict Off.
-            Return Term1InvoiceLineID_DLInvoiceLineLK?.Bursary1Amt
-        End Get
-    End Property
 
-    ''' <summary>
-    ''' Formatted Bursary 1 Amount (Using the Currency Format)
-    ''' </summary>
-    Public ReadOnly Property Term1InvoiceLineID_Bursary1Amt_Formatted As String
-        Get
-            '/// If the user language has been modified for the formatted value then return it 11904
-            Dim userform As String = ""
-            ' The key is the property name as a literal string. Renaming the property does not
-            ' change the key used to look up the user override.
-            If UserGetFormattedValue("Term1InvoiceLineID_Bursary1Amt", userform) Then Return userform
 
-            ' Uses the current culture's currency pattern, e.g. 12.5D shows as "£12.50" under
-            ' en-GB and "$12.50" under en-US. A user override returned above skips this.
-            Return String.Format("{0:c}", Term1InvoiceLineID_Bursary1Amt)
-        End Get
-    End Property
-
-    ''' <summary> Bursary 1 Amt Column Label</summary>
-    Public ReadOnly Property Term1InvoiceLineID_Bursary1Amt_Label As String
-        Get
-            Dim userlabel As String = ""
-            ' The user override is checked before the language lookup, so it replaces the
-            ' translated label text.
-            If UserGetLabelDsc("Term1InvoiceLineID_Bursary1Amt", userlabel) Then Return userlabel
-
-            ' The first argument is the language key, which matches the column name; the
-            ' second is the English text.
-            Return XperiosLanguage.GetLanguageString("Bursary1Amt", "Bursary 1 Amt")
-        End Get
-    End Property
-
-    ''' <summary>
-    ''' Order of checks: user code first, then hide a zero amount in Update mode, otherwise
-    ''' show.
-    ''' </summary>
-    Public ReadOnly Property Term1InvoiceLineID_Bursary1Amt_Visible As Boolean
-        Get
-            '/// Specified
-            Select Case UserCodeCheckVisibility("Term1InvoiceLineID_Bursary1Amt")
-                ' A user-code Hide or Show wins over the view-mode rule below. A field set to
-                ' Show stays visible in Update mode even when its amount is zero.
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-
-                    '/// Hide on special View Mode
-                    Select Case ViewMode
-                        ' Only Update mode hides empty values. Every other view mode falls
-                        ' through to the Return True below and shows the field whatever it
-                        ' holds.
-                        Case ViewModeEnum.Update
-
-                            ' Decimal equality ignores scale, so a stored 0.00 equals 0D and
-                            ' is hidden too. Any non-zero amount, including a negative one, is
-                            ' shown.
-                            If Term1InvoiceLineID_Bursary1Amt = 0D Then
-                                Return False
-                            Else
-                                Return True
-                            End If
-
-                    End Select
-
-                    ' Reached for every view mode other than Update, whatever the amount.
-                    Return True
-            End Select
-
-            ' Reached only if UserCodeCheckVisibility returns a value outside Hide, Show and
-            ' Notspecified.
-            Return False
-        End Get
-    End Property
 
 #End Region
 
 #Region " Invoice Line - Bursary 2 - Amount "
 
-    ''' <summary> Only Used for User Code </summary>
-    <VSEditor("tblDLInvoiceLine", "Bursary2Amt")>
-    Public ReadOnly Property Term1InvoiceLineID_Bursary2Amt As Decimal
-        Get
-            If Bootstrapper.IsDesignMode Then Return 1D
 
-            ' The same nullable-to-Decimal narrowing applies as for Bursary 1.
-            Return Term1InvoiceLineID_DLInvoiceLineLK?.Bursary2Amt
-        End Get
-    End Property
 
-    ''' <summary>
-    ''' Formatted Bursary 2 Amount (Using the Currency Format)
-    ''' </summary>
-    Public ReadOnly Property Term1InvoiceLineID_Bursary2Amt_Formatted As String
-        Get
-            '/// If the user language has been modified for the formatted value then return it 11904
-            Dim userform As String = ""
-            If UserGetFormattedValue("Term1InvoiceLineID_Bursary2Amt", userform) Then Return userform
 
-            Return String.Format("{0:c}", Term1InvoiceLineID_Bursary2Amt)
-        End Get
-    End Property
-
-    ''' <summary> Bursary 2 Amt Column Label</summary>
-    Public ReadOnly Property Term1InvoiceLineID_Bursary2Amt_Label As String
-        Get
-            Dim userlabel As String = ""
-            If UserGetLabelDsc("Term1InvoiceLineID_Bursary2Amt", userlabel) Then Return userlabel
-
-            Return XperiosLanguage.GetLanguageString("Bursary2Amt", "Bursary 2 Amt")
-        End Get
-    End Property
-
-    ''' <summary>
-    ''' Same rule as Bursary 1: user code first, then hide a zero amount in Update mode,
-    ''' otherwise show.
-    ''' </summary>
-    Public ReadOnly Property Term1InvoiceLineID_Bursary2Amt_Visible As Boolean
-        Get
-            '/// Specified
-            Select Case UserCodeCheckVisibility("Term1InvoiceLineID_Bursary2Amt")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-
-                    '/// Hide on special View Mode
-                    Select Case ViewMode
-                        Case ViewModeEnum.Update
-
-                            ' A stored 0.00 counts as zero here as well.
-                            If Term1InvoiceLineID_Bursary2Amt = 0D Then
-                                Return False
-                            Else
-                                Return True
-                            End If
-
-                    End Select
-
-                    Return True
-            End Select
-
-            Return False
-        End Get
-    End Property
 
 #End Region
 
 #Region " Invoice Line - Bursary 1 - Remission "
 
-    ''' <summary> Only Used for User Code </summary>
-    <VSEditor("tblDLInvoiceLine", "Remission")>
-    Public ReadOnly Property Term1InvoiceLineID_Remission As System.Nullable(Of System.Guid)
-        Get
-            ' In design mode this returns a non-Nothing Guid without reading the invoice line,
-            ' so the Update-mode Is Nothing check shows the field.
-            If Bootstrapper.IsDesignMode Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
 
-            ' Stays Nothing both when the invoice line row is absent and when the column is
-            ' null. The Update-mode visibility check cannot tell these two cases apart.
-            Return Term1InvoiceLineID_DLInvoiceLineLK?.Remission
-        End Get
-    End Property
 
-    ''' <summary> Remission Column Label</summary>
-    Public ReadOnly Property Term1InvoiceLineID_Remission_Label As String
-        Get
-            '/// If the user language has been modified for the label then return it 11904
-            Dim userlabel As String = ""
-            If UserGetLabelDsc("Term1InvoiceLineID_Remission", userlabel) Then Return userlabel
-
-            Return XperiosLanguage.GetLanguageString("Remission", "Remission")
-        End Get
-    End Property
-
-    ''' <summary>
-    ''' Remission holds a Guid, not an amount, so emptiness here means Nothing rather than zero.
-    ''' </summary>
-    Public ReadOnly Property Term1InvoiceLineID_Remission_Visible As Boolean
-        Get
-            '/// Specified
-            Select Case UserCodeCheckVisibility("Term1InvoiceLineID_Remission")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-
-                    '/// Hide on special View Mode
-                    Select Case ViewMode
-                        Case ViewModeEnum.Update
-
-                            ' Hidden when there is no invoice line row or no remission is set.
-                            ' Any Guid value is shown.
-                            If (Term1InvoiceLineID_Remission) Is Nothing Then
-                                Return False
-                            Else
-                                Return True
-                            End If
-
-                    End Select
-
-                    Return True
-            End Select
-
-            Return False
-        End Get
-    End Property
 
 #End Region
 
 #Region " Invoice Line - Bursary 1 - Remission Amt "
 
-    ''' <summary> Only Used for User Code </summary>
-    <VSEditor("tblDLInvoiceLine", "RemissionAmt")>
-    Public ReadOnly Property Term1InvoiceLineID_RemissionAmt As Decimal
-        Get
-            If Bootstrapper.IsDesignMode Then Return 1D
 
-            ' The same nullable-to-Decimal narrowing applies as for the bursary amounts.
-            Return Term1InvoiceLineID_DLInvoiceLineLK?.RemissionAmt
-        End Get
-    End Property
 
-    Public ReadOnly Property Term1InvoiceLineID_RemissionAmt_Formatted As String
-        Get
-            Dim userform As String = ""
-            If UserGetFormattedValue("Term1InvoiceLineID_RemissionAmt", userform) Then Return userform
-            ' Same current-culture currency format as the other amounts, applied only when no
-            ' user override exists.
-            Return String.Format("{0:c}", Term1InvoiceLineID_RemissionAmt)
-        End Get
-    End Property
 
-    ''' <summary>Remission Amt Column Label</summary>
-    Public ReadOnly Property Term1InvoiceLineID_RemissionAmt_Label As String
-        Get
-            '/// If the user language has been modified for the label then return it 11904
-            Dim userlabel As String = ""
-            If UserGetLabelDsc("Term1InvoiceLineID_RemissionAmt", userlabel) Then Return userlabel
-
-            Return XperiosLanguage.GetLanguageString("RemissionAmt", "Remission Amt")
-        End Get
-    End Property
-
-    Public ReadOnly Property Term1InvoiceLineID_RemissionAmt_Visible As Boolean
-        Get
-            '/// Specified
-            Select Case UserCodeCheckVisibility("Term1InvoiceLineID_RemissionAmt")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-
-                    '/// Hide on special View Mode
-                    Select Case ViewMode
-                        Case ViewModeEnum.Update
-
-                            ' A stored 0.00 is hidden as well, since Decimal equality ignores
-                            ' scale.
-                            If Term1InvoiceLineID_RemissionAmt = 0D Then
-                                Return False
-                            Else
-                                Return True
-                            End If
-
-                    End Select
-
-                    Return True
-            End Select
-
-            Return False
-        End Get
-    End Property
 
 #End Region
 
 #Region " Invoice Line - Bursary 1 - Discount Code ID "
 
-    ''' <summary> Only Used for User Code </summary>
-    <VSEditor("tblDLInvoiceLine", "DiscountCodeID")>
-    Public ReadOnly Property Term1InvoiceLineID_DiscountCodeID As System.Nullable(Of System.Guid)
-        Get
-            ' In design mode a non-Nothing Guid is returned, so the Update-mode Is Nothing
-            ' check shows the field.
-            If Bootstrapper.IsDesignMode Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
 
-            Return Term1InvoiceLineID_DLInvoiceLineLK?.DiscountCodeID
-        End Get
-    End Property
 
-    ''' <summary> Discount Code ID Column Label</summary>
-    Public ReadOnly Property Term1InvoiceLineID_DiscountCodeID_Label As String
-        Get
-            '/// If the user language has been modified for the label then return it 11904
-            Dim userlabel As String = ""
-            If UserGetLabelDsc("Term1InvoiceLineID_DiscountCodeID", userlabel) Then Return userlabel
-
-            Return XperiosLanguage.GetLanguageString("DiscountCodeID", "Discount Code ID")
-        End Get
-    End Property
-
-    Public ReadOnly Property Term1InvoiceLineID_DiscountCodeID_Visible As Boolean
-        Get
-            '/// Specified
-            Select Case UserCodeCheckVisibility("Term1InvoiceLineID_DiscountCodeID")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-
-                    '/// Hide on special View Mode
-                    Select Case ViewMode
-                        Case ViewModeEnum.Update
-
-                            ' Hidden when no discount code is set or the invoice line row is
-                            ' missing.
-                            If (Term1InvoiceLineID_DiscountCodeID) Is Nothing Then
-                                Return False
-                            Else
-                                Return True
-                            End If
-
-                    End Select
-
-                    Return True
-            End Select
-
-            Return False
-        End Get
-    End Property
 
 #End Region
 
 #Region " Invoice Line - Bursary 1 - Discount Code - Amount "
 
-    ''' <summary> Only Used for User Code </summary>
-    <VSEditor("tblDLInvoiceLine", "DiscountCodeAmt")>
-    Public ReadOnly Property Term1InvoiceLineID_DiscountCodeAmt As Decimal
-        Get
-            If Bootstrapper.IsDesignMode Then Return 1D
 
-            Return Term1InvoiceLineID_DLInvoiceLineLK?.DiscountCodeAmt
-        End Get
-    End Property
 
-    ''' <summary>
-    ''' Formatted Discount Code Amount (Using the Currency Format)
-    ''' </summary>
-    Public ReadOnly Property Term1InvoiceLineID_DiscountCodeAmt_Formatted As String
-        Get
-            '/// If the user language has been modified for the formatted value then return it 11904
-            Dim userform As String = ""
-            If UserGetFormattedValue("Term1InvoiceLineID_DiscountCodeAmt", userform) Then Return userform
 
-            Return String.Format("{0:c}", Term1InvoiceLineID_DiscountCodeAmt)
-        End Get
-    End Property
-
-    ''' <summary> Invoice Line Discount Code Amt Label   </summary>
-    Public ReadOnly Property Term1InvoiceLineID_DiscountCodeAmt_Label As String
-        Get
-            '/// If the user language has been modified for the label then return it 11904
-            Dim userlabel As String = ""
-            If UserGetLabelDsc("Term1InvoiceLineID_DiscountCodeAmt", userlabel) Then Return userlabel
-
-            Return XperiosLanguage.GetLanguageString("DiscountCodeAmt", "Discount Code Amt")
-        End Get
-    End Property
-
-    Public ReadOnly Property Term1InvoiceLineID_DiscountCodeAmt_Visible As Boolean
-        Get
-            '/// Specified
-            Select Case UserCodeCheckVisibility("Term1InvoiceLineID_DiscountCodeAmt")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-
-                    '/// Hide on special View Mode
-                    Select Case ViewMode
-                        Case ViewModeEnum.Update
-
-                            ' A zero discount code amount is hidden in Update mode even when a
-                            ' discount code ID is set, because each field is checked on its
-                            ' own.
-                            If Term1InvoiceLineID_DiscountCodeAmt = 0D Then
-                                Return False
-                            Else
-                                Return True
-                            End If
-
-                    End Select
-
-                    Return True
-            End Select
-
-            Return False
-        End Get
-    End Property
 
 #End Region
 
 #Region " Invoice Line - Bursary 1 - Discount Dsc"
 
-    ''' <summary> Only Used for User Code </summary>
-    <VSEditor("tblDLInvoiceLine", "DiscountDsc", MaxLength:=255)>
-    Public ReadOnly Property Term1InvoiceLineID_DiscountDsc As String
-        Get
-            ' This design-mode text is non-empty, so the Update-mode check shows the field in
-            ' the designer.
-            If Bootstrapper.IsDesignMode Then Return "(DiscountDsc Value)"
 
-            Return Term1InvoiceLineID_DLInvoiceLineLK?.DiscountDsc
-        End Get
-    End Property
 
-    ''' <summary>Invoice Line Discount Dsc Label </summary>
-    Public ReadOnly Property Term1InvoiceLineID_DiscountDsc_Label As String
-        Get
-            '/// If the user language has been modified for the label then return it 11904
-            Dim userlabel As String = ""
-            If UserGetLabelDsc("Term1InvoiceLineID_DiscountDsc", userlabel) Then Return userlabel
-
-            ' The text "Discount" is also used for the Discount amount label. Both fields can
-            ' show the same caption unless one is overridden.
-            Return XperiosLanguage.GetLanguageString("DiscountDsc", "Discount")
-        End Get
-    End Property
-
-    Public ReadOnly Property Term1InvoiceLineID_DiscountDsc_Visible As Boolean
-        Get
-            '/// Specified
-            Select Case UserCodeCheckVisibility("Term1InvoiceLineID_DiscountDsc")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-
-                    '/// Hide on special View Mode
-                    Select Case ViewMode
-                        Case ViewModeEnum.Update
-
-                            ' VB's = treats Nothing as equal to "", so this hides the
-                            ' description both when the invoice line row is missing and when
-                            ' the column is empty. String.Equals or an Is Nothing test would
-                            ' not treat the two cases the same way.
-                            If Term1InvoiceLineID_DiscountDsc = "" Then
-                                Return False
-                            Else
-                                Return True
-                            End If
-
-                    End Select
-
-                    Return True
-            End Select
-
-            Return False
-        End Get
-    End Property
 
 #End Region
 

@@ -14,7 +14,6 @@ Imports Tortenix.Xperios.Shared.ViewModels
 #Region " CLASS "
 
 Partial Public Class HireViewModel
-    Inherits PupilActivityViewModel
 
 #Region " CONSTRUCTION "
 

@@ -7,7 +7,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class HireViewModel
-    Inherits PupilActivityViewModel
 
     Public ReadOnly Property Term1InvoiceLineID_UnitCharge_Formatted As String
         Get
@@ -565,69 +564,8 @@ Partial Public Class HireViewModel
         End Get
     End Property
 
-    Public ReadOnly Property Term1InvoiceLineID_ActivityRate_Label As String
-        Get
-            Dim OutVal As String = ""
-            If Not UserGetLabelDsc("Term1InvoiceLineID_ActivityRate", OutVal) Then
-                OutVal = XperiosLanguage.GetLanguageString("ActivityRate", "Activity Rate")
-            End If
-            Return OutVal
-        End Get
-    End Property
-    Public ReadOnly Property Term1InvoiceLineID_ActivityRate_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Term1InvoiceLineID_ActivityRate")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.[New] Then
-                        If Term1InvoiceLineID_ActivityRate Is Nothing Then Return False
-                        Return True
-                    Else
-                        Return True
-                    End If
-            End Select
-            Return False
-        End Get
-    End Property
 
-    <VSEditor("tblDLInvoiceLine", "PupilID")>
-    Public ReadOnly Property Term1InvoiceLineID_PupilID As Guid?
-        Get
-            If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Return Me.Term1InvoiceLineID_DLInvoiceLineLK?.PupilID
-        End Get
-    End Property
 
-    Public ReadOnly Property Term1InvoiceLineID_PupilID_Label As String
-        Get
-            Dim OutVal As String = ""
-            If Not UserGetLabelDsc("Term1InvoiceLineID_PupilID", OutVal) Then
-                OutVal = XperiosLanguage.GetLanguageString("PupilID", "Pupil ID")
-            End If
-            Return OutVal
-        End Get
-    End Property
-    Public ReadOnly Property Term1InvoiceLineID_PupilID_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Term1InvoiceLineID_PupilID")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.[New] Then
-                        If Term1InvoiceLineID_PupilID Is Nothing Then Return False
-                        Return True
-                    Else
-                        Return True
-                    End If
-            End Select
-            Return False
-        End Get
-    End Property
 
     <VSEditor("tblDLInvoiceLine", "PaidValue")>
     Public ReadOnly Property Term1InvoiceLineID_PaidValue As Decimal
@@ -673,21 +611,5 @@ Partial Public Class HireViewModel
         End Get
     End Property
 
-    <VSEditor("tblDLInvoiceLine", "Reference", MaxLength:=100)>
-    Public ReadOnly Property Term1InvoiceLineID_Reference As String
-        Get
-            If Bootstrapper.IsDesignMode Then Return "(Reference Value)"
-            Return Me.Term1InvoiceLineID_DLInvoiceLineLK?.Reference
-        End Get
-    End Property
-    Public ReadOnly Property Term1InvoiceLineID_Reference_Label As String
-        Get
-            Dim OutVal As String = ""
-            If Not UserGetLabelDsc("Term1InvoiceLineID_Reference", OutVal) Then
-                OutVal = XperiosLanguage.GetLanguageString("Reference", "Reference")
-            End If
-            Return OutVal
-        End Get
-    End Property
 
 End Class

@@ -7,7 +7,6 @@ Imports Tortenix.Xperios.Core
 
 
 Partial Public Class HireViewModel
-    Inherits PupilActivityViewModel
 
 #Region "Properties"
 

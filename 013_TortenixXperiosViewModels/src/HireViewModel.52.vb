@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class HireViewModel
-    Inherits PupilActivityViewModel
 
 #Region "LKServiceTypeViewModel Service Type"
     <VSEditor("tblServiceType", "UseGenericEmailForSLA")> _
@@ -151,50 +150,6 @@ Partial Public Class HireViewModel
                         Return True
                     End If
 
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
-    <VSEditor("tblServiceType", "SignTandCsText", MaxLength:=4000)> _
-    Public ReadOnly Property ServiceType_SignTandCsText As String
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return "(SignTandCsText Value)"
-            End If
-            Dim lk = Me.ServiceType_ServiceTypeLK
-            If lk Is Nothing Then Return Nothing
-            Return lk.SignTandCsText
-        End Get
-    End Property
-    Public ReadOnly Property ServiceType_SignTandCsText_Label() As String
-        Get
-            Dim sLabelDsc As String = ""
-            If Me.UserGetLabelDsc("ServiceType_SignTandCsText", sLabelDsc) Then
-                Return sLabelDsc
-            Else
-                Return XperiosLanguage.GetLanguageString("SignTandCsText", "Sign Tand Cs Text")
-            End If
-        End Get
-    End Property
-    Public ReadOnly Property ServiceType_SignTandCsText_Visible() As Boolean
-        Get
-            Select Case Me.UserCodeCheckVisibility("ServiceType_SignTandCsText")
-                Case TortenixCoreEnums.CheckVisibilityEnum.ForceHide
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.ForceShow
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Default
-                    Dim newMode = Me.ViewMode
-                    If newMode = TortenixCoreEnums.ViewModeEnum.View Then
-                        If ServiceType_SignTandCsText = "" Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        Return True
-                    End If
                 Case Else
                     Return False
             End Select

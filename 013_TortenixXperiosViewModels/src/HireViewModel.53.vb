@@ -9,7 +9,6 @@ Imports Tortenix.Xperios.Shared.ViewModels
 ''' </summary>
 ''' <remarks></remarks>
 Partial Public Class HireViewModel
-    Inherits PupilActivityViewModel
 
     Public Sub New()
         MyBase.New()
@@ -387,115 +386,14 @@ Partial Public Class HireViewModel
     End Property
     Private m_TeacherContactViewModel As ContactViewModel
 
-    Public Property SchoolContactViewModel() As ContactViewModel
-        Get
-            Return Me.m_SchoolContactViewModel
-        End Get
-        Set(ByVal Value As ContactViewModel)
-            If MyBase.ChangePropertyValue(Of ContactViewModel)(Me.m_SchoolContactViewModel, Value) Then Me.RaisePropertyChanged(NameOf(Me.SchoolContactViewModel))
-        End Set
-    End Property
-
-    Public Property CentreContactViewModel() As ContactViewModel
-        Get
-            Return Me.m_CentreContactViewModel
-        End Get
-        Set(ByVal Value As ContactViewModel)
-            If MyBase.ChangePropertyValue(Of ContactViewModel)(Me.m_CentreContactViewModel, Value) Then Me.RaisePropertyChanged(NameOf(Me.CentreContactViewModel))
-        End Set
-    End Property
-
-    Public Property TeacherSummary_IsExpanded() As Boolean
-        Get
-            Return Me.m_TeacherSummary_IsExpanded
-        End Get
-        Set(ByVal Value As Boolean)
-            If MyBase.ChangePropertyValue(Of Boolean)(Me.m_TeacherSummary_IsExpanded, Value) Then
-                ' PropertyChanged is raised only on a change to True; collapsing stores False
-                ' silently. The field starts True, so no load happens until the value goes
-                ' False and then True again, and every later expand reloads.
-                If Value Then
-                    Me.RaisePropertyChanged(NameOf(Me.TeacherSummary_IsExpanded))
-                    Dim loadTask As Task = Task.Run(Async Function()
-                                                        Await Me.Teacher_Summary.LoadAsync()
-                                                    End Function)
-                End If
-            End If
-        End Set
-    End Property
-    Private m_TeacherSummary_IsExpanded As Boolean = True
-
-    Public Property SchoolSummary_IsExpanded() As Boolean
-        Get
-            Return Me.m_SchoolSummary_IsExpanded
-        End Get
-        Set(ByVal Value As Boolean)
-            If MyBase.ChangePropertyValue(Of Boolean)(Me.m_SchoolSummary_IsExpanded, Value) Then
-                ' Same rule as the teacher summary: raised and loaded only on a change to
-                ' True, reloaded on every expand.
-                If Value Then
-                    Me.RaisePropertyChanged(NameOf(Me.SchoolSummary_IsExpanded))
-                    Dim loadTask As Task = Task.Run(Async Function()
-                                                        Await Me.School_Summary.LoadAsync()
-                                                    End Function)
-                End If
-            End If
-        End Set
-    End Property
-    Private m_SchoolSummary_IsExpanded As Boolean = True
-
-    Public Property CentreSummary_IsExpanded() As Boolean
-        Get
-            Return Me.m_CentreSummary_IsExpanded
-        End Get
-        Set(ByVal Value As Boolean)
-            If MyBase.ChangePropertyValue(Of Boolean)(Me.m_CentreSummary_IsExpanded, Value) Then
-                ' Same rule as the teacher summary: raised and loaded only on a change to
-                ' True, reloaded on every expand.
-                If Value Then
-                    Me.RaisePropertyChanged(NameOf(Me.CentreSummary_IsExpanded))
-                    Dim loadTask As Task = Task.Run(Async Function()
-                                                        Await Me.Centre_Summary.LoadAsync()
-                                                    End Function)
-                End If
-            End If
-        End Set
-    End Property
-    Private m_CentreSummary_IsExpanded As Boolean = True
 
 
-    Public Property IsAwaitingProvide() As Boolean
-        Get
-            Return Me.m_InAwaitingProvidedView
-        End Get
-        Set(ByVal Value As Boolean)
-            ' The raised property name is IsAwaitingProvide, which differs from the backing
-            ' field's name.
-            If MyBase.ChangePropertyValue(Of Boolean)(Me.m_InAwaitingProvidedView, Value) Then Me.RaisePropertyChanged(NameOf(Me.IsAwaitingProvide))
-        End Set
-    End Property
+
+
+
+
     Private m_InAwaitingProvidedView As Boolean = False
 
-    Public ReadOnly Property AssignedDate As Date?
-        Get
-            'Make sure HireAssignmentCollection is loaded
-            If Me.HireAssignmentsLoaded = False Then
-                Dim loadTask As Task = Task.Run(Async Function()
-                                                    Await Me.HireAssignmentViewModelCollection.LoadAsync
-                                                End Function)
-            End If
-
-            'Find the first filtered assigment
-
-            If Me.HireAssignmentViewModelCollection IsNot Nothing AndAlso Me.HireAssignmentViewModelCollection.VmFilteredList.Count > 0 Then
-                ' Takes the first entry in the filtered list as it is currently ordered, not
-                ' the earliest DateAssigned.
-                Return Me.HireAssignmentViewModelCollection.VmFilteredList(0).DateAssigned
-            Else
-                Return Nothing
-            End If
-        End Get
-    End Property
 
     Public Property HireAssignmentsLoaded() As Boolean
         Get
@@ -520,26 +418,7 @@ Partial Public Class HireViewModel
     End Property
 
 #Region "Evidence Capture logic"
-    ''' <summary>
-    ''' Overloads hides a base member of the same name. The setter raises no PropertyChanged, so
-    ''' bindings to this property or EvidenceExists are not told when it is replaced.
-    ''' </summary>
-    Public Overloads Property RemissionEvidenceViewModelCollection() As RemissionEvidenceViewModelCollection
-        Get
-            Return Me._RemissionEvidenceViewModelCollection
-        End Get
-        Set
-            Me._RemissionEvidenceViewModelCollection = Value
-        End Set
-    End Property
 
-    Public ReadOnly Property EvidenceExists As Boolean
-        Get
-            ' Counts the filtered list only, so evidence excluded by the current filter does
-            ' not count.
-            Return Me.RemissionEvidenceViewModelCollection IsNot Nothing AndAlso Me.RemissionEvidenceViewModelCollection.VmFilteredList.Count > 0
-        End Get
-    End Property
 
 #End Region
 
@@ -560,40 +439,10 @@ Partial Public Class HireViewModel
         End Get
     End Property
 
-    ''' <summary>
-    ''' Fixed English text, not passed through XperiosLanguage as Evidence_Header and
-    ''' Journal_Header are.
-    ''' </summary>
-    Public ReadOnly Property Hire_Header() As String
-        Get
-            Return "Hire Details"
-        End Get
-    End Property
 
-    Public ReadOnly Property Pupil_Header() As String
-        Get
-            Return "Pupil Details"
-        End Get
-    End Property
 
-    Public ReadOnly Property Teacher_Header() As String
-        Get
-            Return "Teacher Details"
-        End Get
-    End Property
-    Public ReadOnly Property AssignResource_Label() As String
-        Get
-            Return "Assign Resource"
-        End Get
-    End Property
 #End Region
 
-    Public ReadOnly Property DepositOffered As Boolean
-        Get
-            ' Reflects the activity rate's RequestDeposit flag and has no setter of its own.
-            Return Me.ActivityRate_RequestDeposit
-        End Get
-    End Property
 
     Public Overrides Function AllowWithdrawal() As Boolean
         ' Allowed only in the Summary and WithdrawalRequest modes, only while the pupil is in
@@ -610,16 +459,6 @@ Partial Public Class HireViewModel
         End If
     End Function
 
-    Public Overrides ReadOnly Property ActivityDsc() As String
-        Get
-            ' "" rather than Nothing when there is no hire lookup.
-            If Me.LKHireViewModel IsNot Nothing Then
-                Return Me.LKHireViewModel.ResourceGroupDsc
-            Else
-                Return ""
-            End If
-        End Get
-    End Property
 
     Public Overrides ReadOnly Property ActivityDate() As Date
         Get
@@ -667,12 +506,6 @@ Partial Public Class HireViewModel
         End Get
     End Property
 
-    Public Overrides ReadOnly Property StatusIcon() As String
-        Get
-            'Return hidden to allow xaml layout
-            Return "TransferNone"
-        End Get
-    End Property
 
     Public Overrides ReadOnly Property StatusIconToolTip() As String
         Get
@@ -702,46 +535,8 @@ Partial Public Class HireViewModel
         End Get
     End Property
 
-    Public Overrides ReadOnly Property ProgressedTo() As Guid?
-        Get
-            ' Requires LKHireViewModel to be set. ActivityDsc returns "" when it is Nothing,
-            ' but this property does not guard.
-            Return Me.LKHireViewModel.ProgressedTo
-        End Get
-    End Property
 
-    Public Overrides ReadOnly Property FirstName As String
-        Get
-            If Bootstrapper.IsDesignMode = False Then
-                ' Nothing means there is no lookup, while "" means a lookup exists but has no
-                ' PupilID; callers can tell the two apart.
-                If Me.LKPupilActivityViewModel Is Nothing Then Return Nothing
-                If Me.LKPupilActivityViewModel.GetValue(Of Guid?)(NameOf(FindUs.PupilID)) IsNot Nothing Then
-                    Return Me.LKPupilActivityViewModel.GetValue(Of String)(NameOf(FindUs.FirstName))
-                Else
-                    Return ""
-                End If
-            Else
-                Return "(FirstName)"
-            End If
-        End Get
-    End Property
 
-    Public Overrides ReadOnly Property LastName() As String
-        Get
-            If Bootstrapper.IsDesignMode = False Then
-                ' Same Nothing versus "" rule as FirstName.
-                If Me.LKPupilActivityViewModel Is Nothing Then Return Nothing
-                If Me.LKPupilActivityViewModel.GetValue(Of Guid?)(NameOf(FindUs.PupilID)) IsNot Nothing Then
-                    Return Me.LKPupilActivityViewModel.GetValue(Of String)(NameOf(FindUs.LastName))
-                Else
-                    Return ""
-                End If
-            Else
-                Return "(LastName)"
-            End If
-        End Get
-    End Property
 
 
 End Class

@@ -6,27 +6,8 @@ Imports Tortenix.Xperios.ViewModels.ILKActivityRateViewModel.ActivityRateEnum
 Imports Tortenix.Xperios.ViewModels.ILookupFilter
 
 Partial Public Class HireViewModel
-    Inherits PupilActivityViewModel
 
 #Region "UserCode"
-    Public Overrides Function FilterLookup(Of T)(LKName As String, LKList As List(Of T)) As List(Of T)
-        Select Case LKName
-            Case "ActivityRate"
-                ' A null list returns Nothing, not an empty list.
-                Return LKList?.Where(Function(x) CType(x, ILKActivityRateViewModel).FilterActivity_ActivityRateEnum).ToList
-            Case "ServiceType"
-                ' Items must implement ILKServiceTypeViewModel. Only active service types in the
-                ' Hire category are offered.
-                Return LKList?.Where(Function(x) TryCast(x, ILKServiceTypeViewModel).IsActive AndAlso
-                                               TryCast(x, ILKServiceTypeViewModel).ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Hire).ToList
-            Case "ResourceType"
-                Return LKList?.Where(Function(x) CType(x, ILKResourceTypeViewModel).FilterActivity_ResourceType).ToList
-            Case "Remission"
-                Return LKList?.Where(Function(x) CType(x, ILKRemissionViewModel).FilterActivity_Remission(Me)).ToList
-            Case Else
-                Return MyBase.FilterLookup(LKName, LKList)
-        End Select
-    End Function
 
     Public Overrides Sub TabIndexChanged(NewTabIndex As Integer)
         Select Case NewTabIndex
@@ -56,15 +37,6 @@ Partial Public Class HireViewModel
     End Sub
 
 
-    ''' <summary>
-    ''' Return True for Appropriate labels
-    ''' </summary>
-    Public Overrides Function UserGetLabelDsc(PropertyName As String, ByRef FormattedValue As String) As Boolean
-        Select Case PropertyName
-
-        End Select
-        Return False
-    End Function
 
     Public Overrides Function UserGetFormattedValue(propertyName As String, ByRef FormattedValue As String) As Boolean
         Select Case propertyName
@@ -232,9 +204,6 @@ Partial Public Class HireViewModel
         End If
     End Sub
 
-    Public Overrides Async Function AfterUpdateUserCodeAsync() As Task(Of ServerReplyContext)
-        Return ServerReplyContext.Complete
-    End Function
 
     ''' <summary>
     ''' Bookings outside the activity are listed only when Offered, Declined, awaiting Validation or
@@ -244,36 +213,8 @@ Partial Public Class HireViewModel
         Return IsInActivity OrElse Status = "O" OrElse Status = "D" OrElse Status = "V" OrElse Status = "W"
     End Function
 
-    ''' <summary>
-    ''' GET the Lookup value for the property
-    ''' </summary>
-    Protected Friend Overrides ReadOnly Property LKServiceTypeViewModel As LKServiceTypeViewModel
-        Get
-            Return ServiceType_ServiceTypeLK
-        End Get
-    End Property
-    Protected Friend Overrides ReadOnly Property ServiceTypeCategory As ServiceTypeModel.ServiceTypeCategoryEnum
-        Get
-            Return CType(ServiceType_ServiceTypeCategory, ServiceTypeModel.ServiceTypeCategoryEnum)
-        End Get
-    End Property
 
-    Public Async Function LoadHireRemissionEvidenceAsync() As Task(Of ServerReplyContext)
-        Try
-            Await LoadPupilActivityRemissionAsync()
 
-        Finally
-        End Try
-        Return ServerReplyContext.Complete
-    End Function
-
-    Public Async Function LoadHireAsync() As Task(Of ServerReplyContext)
-        Try
-            Await LoadAssignmentsAsync()
-        Finally
-        End Try
-        Return ServerReplyContext.Complete
-    End Function
 
     Private Sub PupilViewModelPropertyChanged(sender As Object, e As System.ComponentModel.PropertyChangedEventArgs)
         Select Case e.PropertyName
@@ -283,32 +224,9 @@ Partial Public Class HireViewModel
     End Sub
 
 
-    Protected Friend Async Function LoadAssignmentsAsync() As Task
-        Try
-            Await LoadLookupTeacherAsync() 'load Staff codes
-            Await LoadLookupSchoolAsync()
-            Await LoadLookupCentreAsync()
-        Finally
-        End Try
-    End Function
 
-    Private Async Function LoadLookupTeacherAsync() As Task(Of ServerReplyContext)
-    End Function
-    Private Async Function LoadLookupSchoolAsync() As Task(Of ServerReplyContext)
-    End Function
-    Private Async Function LoadLookupCentreAsync() As Task(Of ServerReplyContext)
-    End Function
 
-    Protected Friend Async Function AssignResourceAsync(ResourceViewModel As ResourceViewModel, MarkAsProvided As Boolean, DateReturnDue As Date?) As Task
 
-    End Function
-
-    ''' <summary>
-    ''' Activity Specific Calculations
-    ''' </summary>
-    Protected Friend Overrides Async Function CalculateValuesAsync() As Task(Of ServerReplyContext)
-        Return ServerReplyContext.Complete
-    End Function
 
 #End Region
 

@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Models
 Imports Zendevio.Models
 
 Partial Public Class HireViewModel
-    Inherits PupilActivityViewModel
 
     ''' <summary>
     ''' Runs without being awaited by its caller, so the lookup result is applied later, when the

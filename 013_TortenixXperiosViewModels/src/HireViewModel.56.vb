@@ -12,7 +12,6 @@ Imports Tortenix.Xperios.ClientServices
 #Region "Hire ViewModel "
 
 Partial Public Class HireViewModel
-  Inherits PupilActivityViewModel
 
 #Region " Overloaded Properties "
 

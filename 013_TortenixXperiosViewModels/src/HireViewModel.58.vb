@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class HireViewModel
-	Inherits Xperios.ViewModels.PupilActivityViewModel
 
 #Region " Deprecated functions "
 
@@ -87,15 +86,6 @@ Partial Public Class HireViewModel
 
 #End Region
 
-	Protected Overrides Async Function GetItemAsync() As Task(Of ServerReplyContext)
-		' Loads only when no model is present, using mask 0, so assignment records are not
-		' fetched.
-		If Me.ItemModel Is Nothing Then
-			Return Await Me.GetItemAsync(0)
-		Else
-			Return New ServerReplyContext
-		End If
-	End Function
 
 	Protected Overrides Async Function GetItemAsync(ByVal dependantsMask As Integer) As Task(Of ServerReplyContext)
 		Return Await Me.GetItemAsync(Me.HireID, dependantsMask)

@@ -7,8 +7,7 @@ Imports Tortenix.Xperios.Models
 ''' View model for a pupil's hire. It saves through HireProxy and mirrors changes into the sync
 ''' database.
 ''' </summary>
-Public Class HireViewModel
-    Inherits PupilActivityViewModel
+Public Partial Class HireViewModel
 
     ''' <summary>
     ''' Steps run in order, and each runs only if the one before succeeded. The first failing reply
@@ -147,36 +146,6 @@ Public Class HireViewModel
 
     End Function
 
-    Public Overrides Async Function EnsureBooker_BookerLKLoadedAsync() As Task
-
-        ' The lookup is fetched when nothing is cached or when the cached ID no longer matches
-        ' Booker, so changing Booker forces a reload.
-        If (Me.m_Booker_BookerLK Is Nothing OrElse Me.m_Booker_BookerLK.ID <> Me.Booker) Then
-
-            Dim objServerReply = Await New BookerProxy(Me.UseMaster, False).BookerLookupItemAsync(Me.Booker.Value)
-
-            ' On failure the error is shown instead of thrown, and the old cached lookup stays, so
-            ' a later call tries again.
-            If (Not objServerReply.Success) Then
-
-                BaseViewModel.DisplayErrorMessage("Lookup Booker", objServerReply.ErrorContext, Nothing)
-
-            Else
-
-                Me.m_Booker_BookerLK = New LKBookerViewModel With {.LKBookerModel = objServerReply.Model}
-
-                ' Both properties are raised so bindings to the lookup and to the display name
-                ' refresh.
-                Me.RaisePropertyChanged(NameOf(Me.Booker_BookerLK))
-                Me.RaisePropertyChanged(NameOf(Me.Booker_DisplayName))
-
-                Me.LookupPopulated(NameOf(Me.Booker_BookerLK))
-
-            End If
-
-        End If
-
-    End Function
 
     Public Async Function LoadBooker_BookerLKAsync() As Task
 

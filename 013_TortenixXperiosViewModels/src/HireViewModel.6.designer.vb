@@ -12,7 +12,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class HireViewModel
-    Inherits ViewModels.PupilActivityViewModel
 
     'Members/Properties etc
 
@@ -197,49 +196,8 @@ Partial Public Class HireViewModel
     End Property
 
 
-    ''' <summary>
-    ''' Get or set the StartDate
-    ''' </summary>
-    Public Overrides Property StartDate As Date?
-        Get
-            If Bootstrapper.IsDesignMode Then Return CType("01-Jan-2000", Date?)
-            If Not ItemModel Is Nothing Then
-                Return If(ItemModel.StartDate.HasValue, ItemModel.StartDate, Nothing)
-            ElseIf Not LKHireViewModel Is Nothing Then
-                Return LKHireViewModel.GetValue(Of Date?)("StartDate")
-            End If
-            Return Nothing
-        End Get
-        Set(value As Date?)
-            If Not ItemModel Is Nothing Then
-                Dim oldValue As Date? = ItemModel.StartDate
-                If ChangePropertyValue(Of Date?)(ItemModel.StartDate, value, "StartDate") Then
-                    RaisePropertyChanged("StartDate")
-                    RaisePropertyChanged("StartDate_Formatted")
-                    RaisePropertyChanged("StartDate_Visible")
-                End If
-                ItemModel.MarkAsModified()
-                If Attached Then ParentCollection.Modified = True
-                Modified = True
-                PropertyModified(Of Date?)("StartDate", oldValue, True)
-            End If
-        End Set
-    End Property
 
 
-    ''' <summary>
-    ''' Your new label for the property StartDate
-    ''' </summary>
-    Public Overrides ReadOnly Property StartDate_Label As String
-        Get
-            Dim result As String = ""
-            If Not UserGetLabelDsc("StartDate", result) Then
-                result = XperiosLanguage.GetLanguageString("StartDate",
-                                                    "Start Date")
-            End If
-            Return result
-        End Get
-    End Property
 
 
     ''' <summary>
@@ -284,15 +242,6 @@ Partial Public Class HireViewModel
     End Property
 
 
-    Public Overrides ReadOnly Property StartDate_ToolTip As String
-        Get
-            Dim result As String = UserDefinedToolTip("StartDate")
-            If result = "" Then
-                result = ""
-            End If
-            Return result
-        End Get
-    End Property
 
 
     ''' <summary>
@@ -334,49 +283,8 @@ Partial Public Class HireViewModel
     End Property
 
 
-    ''' <summary>
-    ''' Get or set the Status
-    ''' </summary>
-    Public Overrides Property Status As String
-        Get
-            If Bootstrapper.IsDesignMode Then Return "A"
-            If Not ItemModel Is Nothing Then
-                Return ItemModel.Status
-            ElseIf Not LKHireViewModel Is Nothing Then
-                Return LKHireViewModel.GetValue(Of String)("Status")
-            End If
-            Return Nothing
-        End Get
-        Set(value As String)
-            If value Is Nothing Then Exit Property
-            If Not ItemModel Is Nothing Then
-                Dim oldValue As String = ItemModel.Status
-                If ChangePropertyValue(Of String)(ItemModel.Status, value, "Status") Then
-                    RaisePropertyChanged("Status")
-                    RaisePropertyChanged("Status_Formatted")
-                End If
-                ItemModel.MarkAsModified()
-                If Attached Then ParentCollection.Modified = True
-                Modified = True
-                PropertyModified(Of String)("Status", oldValue, True)
-            End If
-        End Set
-    End Property
 
 
-    ''' <summary>
-    ''' Your new label for the property Status
-    ''' </summary>
-    Public Overrides ReadOnly Property Status_Label As String
-        Get
-            Dim result As String = ""
-            If Not UserGetLabelDsc("Status", result) Then
-                result = XperiosLanguage.GetLanguageString("Status",
-                                                    "Status")
-            End If
-            Return result
-        End Get
-    End Property
 
 
     ''' <summary>
@@ -400,223 +308,28 @@ Partial Public Class HireViewModel
     End Property
 
 
-    ''' <summary>
-    ''' The property Status visibility
-    ''' </summary>
-    Public ReadOnly Property Status_Active_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Status_Active")
-                Case CheckVisibilityEnum.Hide
-                    Return False
-                Case CheckVisibilityEnum.Show
-                    Return True
-                Case CheckVisibilityEnum.Standard
-                    Return True
-            End Select
-            Return False
-        End Get
-    End Property
 
 
-    ''' <summary>
-    ''' The property Status visibility
-    ''' </summary>
-    Public ReadOnly Property Status_Cancelled_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Status_Cancelled")
-                Case CheckVisibilityEnum.Hide
-                    Return False
-                Case CheckVisibilityEnum.Show
-                    Return True
-                Case CheckVisibilityEnum.Standard
-                    Return True
-            End Select
-            Return False
-        End Get
-    End Property
 
 
-    ''' <summary>
-    ''' The property Status visibility
-    ''' </summary>
-    Public ReadOnly Property Status_OfferDeclined_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Status_OfferDeclined")
-                Case CheckVisibilityEnum.Hide
-                    Return False
-                Case CheckVisibilityEnum.Show
-                    Return True
-                Case CheckVisibilityEnum.Standard
-                    Return True
-            End Select
-            Return False
-        End Get
-    End Property
 
 
-    ''' <summary>
-    ''' The property Status visibility
-    ''' </summary>
-    Public ReadOnly Property Status_Evaluating_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Status_Evaluating")
-                Case CheckVisibilityEnum.Hide
-                    Return False
-                Case CheckVisibilityEnum.Show
-                    Return True
-                Case CheckVisibilityEnum.Standard
-                    Return True
-            End Select
-            Return False
-        End Get
-    End Property
 
 
-    ''' <summary>
-    ''' The property Status visibility
-    ''' </summary>
-    Public ReadOnly Property Status_ModificationRequested_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Status_ModificationRequested")
-                Case CheckVisibilityEnum.Hide
-                    Return False
-                Case CheckVisibilityEnum.Show
-                    Return True
-                Case CheckVisibilityEnum.Standard
-                    Return True
-            End Select
-            Return False
-        End Get
-    End Property
 
 
-    ''' <summary>
-    ''' The property Status visibility
-    ''' </summary>
-    Public ReadOnly Property Status_Offered_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Status_Offered")
-                Case CheckVisibilityEnum.Hide
-                    Return False
-                Case CheckVisibilityEnum.Show
-                    Return True
-                Case CheckVisibilityEnum.Standard
-                    Return True
-            End Select
-            Return False
-        End Get
-    End Property
 
 
-    ''' <summary>
-    ''' The property Status visibility
-    ''' </summary>
-    Public ReadOnly Property Status_RequestedCancellation_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Status_RequestedCancellation")
-                Case CheckVisibilityEnum.Hide
-                    Return False
-                Case CheckVisibilityEnum.Show
-                    Return True
-                Case CheckVisibilityEnum.Standard
-                    Return True
-            End Select
-            Return False
-        End Get
-    End Property
 
 
-    ''' <summary>
-    ''' The property Status visibility
-    ''' </summary>
-    Public ReadOnly Property Status_ValidationRequired_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Status_ValidationRequired")
-                Case CheckVisibilityEnum.Hide
-                    Return False
-                Case CheckVisibilityEnum.Show
-                    Return True
-                Case CheckVisibilityEnum.Standard
-                    Return True
-            End Select
-            Return False
-        End Get
-    End Property
 
 
-    ''' <summary>
-    ''' The property Status visibility
-    ''' </summary>
-    Public ReadOnly Property Status_Waiting_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Status_Waiting")
-                Case CheckVisibilityEnum.Hide
-                    Return False
-                Case CheckVisibilityEnum.Show
-                    Return True
-                Case CheckVisibilityEnum.Standard
-                    Return True
-            End Select
-            Return False
-        End Get
-    End Property
 
 
-    Public Overrides ReadOnly Property Status_ToolTip As String
-        Get
-            Dim result As String = UserDefinedToolTip("Status")
-            If result = "" Then
-                result = XperiosLanguage.GetLanguageString("Status_ToolTip",
-                                                    "R-Request, O-Offered, A-Accepted, C-Cancelled")
-            End If
-            Return result
-        End Get
-    End Property
 
 
-    ''' <summary>
-    ''' Get or set the Subsidy
-    ''' </summary>
-    Public Overrides Property Subsidy As Guid?
-        Get
-            If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            If Not ItemModel Is Nothing Then
-                Return If(ItemModel.Subsidy.HasValue, ItemModel.Subsidy, Nothing)
-            ElseIf Not LKHireViewModel Is Nothing Then
-                Return LKHireViewModel.GetValue(Of Guid?)("Subsidy")
-            End If
-            Return Nothing
-        End Get
-        Set(value As Guid?)
-            If Not ItemModel Is Nothing Then
-                Dim oldValue As Guid? = ItemModel.Subsidy
-                If ChangePropertyValue(Of Guid?)(ItemModel.Subsidy, value, "Subsidy") Then
-                    RaisePropertyChanged("Subsidy")
-                    RaisePropertyChanged("Subsidy_Visible")
-                    RaisePropertyChanged("Subsidy_SubsidyLK")
-                End If
-                ItemModel.MarkAsModified()
-                If Attached Then ParentCollection.Modified = True
-                Modified = True
-                PropertyModified(Of Guid?)("Subsidy", oldValue, True)
-            End If
-        End Set
-    End Property
 
 
-    ''' <summary>
-    ''' Your new label for the property Subsidy
-    ''' </summary>
-    Public Overrides ReadOnly Property Subsidy_Label As String
-        Get
-            Dim result As String = ""
-            If Not UserGetLabelDsc("Subsidy", result) Then
-                result = XperiosLanguage.GetLanguageString("Subsidy",
-                                                    "Subsidy")
-            End If
-            Return result
-        End Get
-    End Property
 
 
     ''' <summary>
@@ -669,15 +382,6 @@ Partial Public Class HireViewModel
     End Property
 
 
-    Public Overrides ReadOnly Property Subsidy_ToolTip As String
-        Get
-            Dim result As String = UserDefinedToolTip("Subsidy")
-            If result = "" Then
-                result = ""
-            End If
-            Return result
-        End Get
-    End Property
 
 
     ''' <summary>

@@ -4,7 +4,6 @@ Imports VelneNor
 Imports Tortenix.Xperios.Core
 
 Partial Public Class HireViewModel
-    Inherits PupilActivityViewModel
 
     ''' <summary>
     ''' Each field here follows the same pattern: a raw value read through a lookup, then Formatted,

@@ -1,31 +1,7 @@
 Imports Tortenix.Xperios.Models
 
 Partial Public Class HireViewModel
-    Inherits PupilActivityViewModel
 
-    ''' <summary>
-    ''' Every data proxy collection is created here before any load runs, so the lookup and load
-    ''' functions can assume none of them is Nothing.
-    ''' </summary>
-    Sub New()
-        MyBase.New
-        _LKServiceTypeViewModelCollection = New Tortenix.Xperios.DataProxy.LKServiceTypeDPCollection(Of ILKServiceTypeViewModel)
-        _LKSchoolViewModelCollection = New Tortenix.Xperios.DataProxy.LKSchoolDPCollection(Of ILKSchoolViewModel)
-        _LKCentreViewModelCollection = New Tortenix.Xperios.DataProxy.LKCentreDPCollection(Of ILKCentreViewModel)
-        _HireAssignmentViewModelCollection = New Tortenix.Xperios.DataProxy.HireAssignmentDPCollection(Of IHireAssignmentViewModel)
-        _LKPupilViewModelCollection = New Tortenix.Xperios.DataProxy.LKPupilDPCollection(Of ILKPupilViewModel)
-
-        _LKAcademicYearViewModelCollection = New Tortenix.Xperios.DataProxy.LKAcademicYearDPCollection(Of ILKAcademicYearViewModel)
-        _LKAcademicYearTermViewModelCollection = New Tortenix.Xperios.DataProxy.LKAcademicYearTermDPCollection(Of ILKAcademicYearTermViewModel)
-
-        _TeacherViewModelCollection = New Tortenix.Xperios.DataProxy.TeacherDPCollection(Of ITeacherViewModel)
-        _SchoolGroupCollection = New Tortenix.Xperios.DataProxy.SchoolGroupDPCollection(Of ISchoolGroupViewModel)
-
-
-        _LKDLInvoiceLineViewModelCollection = New Tortenix.Xperios.DataProxy.LKDLInvoiceLineDPCollection(Of ILKDLInvoiceLineViewModel)
-
-        _HireViewModelCollection = New DataProxy.HireDPCollection(Of IHireViewModel)
-    End Sub
 
     Public Sub New(ByVal Hire As IHireModel)
         ' Me.New runs first so all collections exist before Model is assigned.
@@ -171,14 +147,6 @@ Partial Public Class HireViewModel
 
     End Function
 
-    Friend Overridable Async Function EnsureTerm3InvoiceLineID_DLInvoiceLineLKLoadedAsync() As Task
-        If Not Me.Term3InvoiceLineID_DLInvoiceLineLKViewModel Is Nothing AndAlso Me.Term3InvoiceLineID_DLInvoiceLineLKViewModel.Model Is Nothing Then
-            Await Me.Term3InvoiceLineID_DLInvoiceLineLKViewModel.ReloadModelAsync()
-
-        End If
-
-
-    End Function
 
     Friend Overridable Async Function EnsureTerm4InvoiceLineID_DLInvoiceLineLKLoadedAsync() As Task
         If Not Me.Term4InvoiceLineID_DLInvoiceLineLKViewModel Is Nothing AndAlso Me.Term4InvoiceLineID_DLInvoiceLineLKViewModel.Model Is Nothing Then
@@ -189,14 +157,6 @@ Partial Public Class HireViewModel
 
     End Function
 
-    Friend Overridable Async Function EnsureTerm5InvoiceLineID_DLInvoiceLineLKLoadedAsync() As Task
-        If Not Me.Term5InvoiceLineID_DLInvoiceLineLKViewModel Is Nothing AndAlso Me.Term5InvoiceLineID_DLInvoiceLineLKViewModel.Model Is Nothing Then
-            Await Me.Term5InvoiceLineID_DLInvoiceLineLKViewModel.ReloadModelAsync()
-
-        End If
-
-
-    End Function
 
     Friend Overridable Async Function EnsureTerm6InvoiceLineID_DLInvoiceLineLKLoadedAsync() As Task
         If Not Me.Term6InvoiceLineID_DLInvoiceLineLKViewModel Is Nothing AndAlso Me.Term6InvoiceLineID_DLInvoiceLineLKViewModel.Model Is Nothing Then
@@ -207,18 +167,6 @@ Partial Public Class HireViewModel
 
     End Function
 
-    ''' <summary>
-    ''' The same guard as the term lookups applies: it does nothing when no transferred-from
-    ''' hire is linked or when it is already loaded.
-    ''' </summary>
-    Friend Overridable Async Function EnsureTransferedFrom_HireLKLoadedAsync() As Task
-        If Not Me.TransferedFrom_HireLKViewModel Is Nothing AndAlso Me.TransferedFrom_HireLKViewModel.Model Is Nothing Then
-            Await Me.TransferedFrom_HireLKViewModel.ReloadModelAsync()
-
-        End If
-
-
-    End Function
 
     Friend Overridable Async Function EnsureProgressedFrom_HireLKLoadedAsync() As Task
         If Not Me.ProgressedFrom_HireLKViewModel Is Nothing AndAlso Me.ProgressedFrom_HireLKViewModel.Model Is Nothing Then
@@ -229,14 +177,6 @@ Partial Public Class HireViewModel
 
     End Function
 
-    Friend Overridable Async Function EnsurePupilID_PupilLKLoadedAsync() As Task
-        If Not Me.PupilID_PupilLKViewModel Is Nothing AndAlso Me.PupilID_PupilLKViewModel.Model Is Nothing Then
-            Await Me.PupilID_PupilLKViewModel.ReloadModelAsync()
-
-        End If
-
-
-    End Function
 
     ''' <summary>
     ''' These wrappers add nothing beyond awaiting the matching Ensure function, so its no-op

@@ -10,8 +10,7 @@ Imports Tortenix.Xperios.Shared.ViewModels
 ''' a visibility rule and, where it applies, a checkbox state. Each edit updates the model's
 ''' modified flags and records the old value through PropertyModified.
 ''' </summary>
-Public Class HireViewModel
-  Inherits PupilActivityViewModel
+Public Partial Class HireViewModel
 
 #Region "Constructors"
 

@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Client
 Imports Tortenix.Xperios.Core
 
 Partial Public Class HireViewModel
-    Inherits PupilActivityViewModel
 
 #Region "-=[ Activity Rate ]=-"
     ''' <summary>

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Core
 
 Partial Public Class HireViewModel
-	Inherits PupilActivityViewModel
 
 	''' <summary>
 	''' Loads the booker only when Booker_BookerLK yields Nothing, so calling this after a load does

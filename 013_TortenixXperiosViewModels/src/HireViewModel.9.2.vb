@@ -7,54 +7,10 @@ Imports Tortenix.Xperios.Core.TortenixCoreBasic
 Imports Tortenix.Xperios.Models
 
 Partial Public Class HireViewModel
-    Inherits PupilActivityViewModel
 
 
 #Region "Invoicing fields..."
-    ''' <summary>
-    ''' Visibility rule shared by every field below: a user-code Hide or Show always wins,
-    ''' otherwise the field shows while editing or filtering and, in other modes, only when it
-    ''' holds a value.
-    ''' </summary>
-    Public ReadOnly Property Term5InvoiceLineID_VATRate_Visible As Boolean
-        Get
-            ' UserCodeCheckVisibility is asked first so that a per-site override is never
-            ' beaten by the view mode or by the stored value.
-            Select Case UserCodeCheckVisibility("Term5InvoiceLineID_VATRate")
-                Case CheckVisibilityEnum.Hide : Return False
-                Case CheckVisibilityEnum.Show : Return True
-                Case Else
-                    ' Edit and Filter always show the field, even when empty, so the user can
-                    ' type a value or filter on it.
-                    If ViewMode = FormViewModeEnum.Edit OrElse ViewMode = FormViewModeEnum.Filter Then
-                        Return True
-                    Else
-                        ' In read-only modes a VAT rate of exactly zero hides the field, so a
-                        ' genuine zero rate looks the same as no rate.
-                        If Term5InvoiceLineID_VATRate = 0 Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    End If
-            End Select
-        End Get
-    End Property
 
-    ''' <summary>
-    ''' VSEditor binds this property to the Cost column of tblDLInvoiceLine.
-    ''' </summary>
-    <VSEditor("tblDLInvoiceLine", "Cost")>
-    Public ReadOnly Property Term5InvoiceLineID_Cost As Decimal
-        Get
-            ' Design mode returns 1 rather than zero so the field passes the non-zero
-            ' visibility test and appears on the designer surface.
-            If IsDesignMode Then Return 1
-            ' With no invoice line loaded the cost reads as zero, not Nothing, so callers
-            ' never have to handle a missing line.
-            Return If(Term5InvoiceLineID_DLInvoiceLineLK?.Cost, Decimal.Zero)
-        End Get
-    End Property
     ''' <summary>
     ''' Display text for the cost; text supplied by user code is used as is, otherwise it falls
     ''' back to currency formatting.

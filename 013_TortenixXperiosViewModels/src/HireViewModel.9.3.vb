@@ -9,7 +9,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class HireViewModel
-    Inherits PupilActivityViewModel
 #Region "LK Stuff"
 #Region "LK Term6InvoiceLineID Value"
 
@@ -60,72 +59,11 @@ Partial Public Class HireViewModel
         End Get
     End Property
 
-    Public Overrides ReadOnly Property Term6InvoiceLineID_ToolTip As String
-        Get
-            Term6InvoiceLineID_ToolTip = UserDefinedToolTip("Term6InvoiceLineID")
-            If Term6InvoiceLineID_ToolTip = "" Then
-                Term6InvoiceLineID_ToolTip = ""
-            End If
-        End Get
-    End Property
 #End Region
 
 #Region "LK TransferedFrom Value"
 
-    Public Overrides Property TransferedFrom As Guid?
-        Get
-            ' Values are resolved in a fixed order: a design-time placeholder, then the loaded
-            ' ItemModel, then the lookup view model, and otherwise Nothing.
-            If Bootstrapper.IsDesignMode Then
-                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            ElseIf Not ItemModel Is Nothing Then
-                If ItemModel.TransferedFrom.HasValue Then
-                    Return ItemModel.TransferedFrom
-                Else
-                    Return Nothing
-                End If
-            ElseIf Not LKHireViewModel Is Nothing Then
-                Return LKHireViewModel.GetValue(Of Guid?)("TransferedFrom")
-            Else
-                Return Nothing
-            End If
-        End Get
-        Set(value As Guid?)
-            ' Without an ItemModel, for example when only lookup data is loaded, assignments
-            ' are ignored.
-            If Not ItemModel Is Nothing Then
-                Dim OldValue As Guid? = ItemModel.TransferedFrom
-                ' Change notifications are raised only when ChangePropertyValue reports a
-                ' change. The modified flags below are set on every assignment, even when the
-                ' value is the same.
-                If ChangePropertyValue(ItemModel.TransferedFrom, value, "TransferedFrom") Then
-                    RaisePropertyChanged("TransferedFrom")
-                    RaisePropertyChanged("TransferedFrom_Visible")
-                    ' The lookup-backed companion property is refreshed too, so a bound picker
-                    ' follows the new ID.
-                    RaisePropertyChanged("TransferedFrom_TransferedFromLK")
-                End If
-                ItemModel.MarkAsModified()
-                ' The parent collection is flagged only when this item is attached to it.
-                If Attached Then
-                    ParentCollection.Modified = True
-                End If
-                Modified = True
-                PropertyModified("TransferedFrom", OldValue, True)
-            End If
-        End Set
-    End Property
 
-    Public Overrides ReadOnly Property TransferedFrom_Label As String
-        Get
-            TransferedFrom_Label = ""
-            ' UserGetLabelDsc returns False when there is no user-defined label. The language
-            ' string is then used, with the text given as the default.
-            If UserGetLabelDsc("TransferedFrom", TransferedFrom_Label) = False Then
-                TransferedFrom_Label = XperiosLanguage.GetLanguageString("TransferedFrom", "Transfered From")
-            End If
-        End Get
-    End Property
 
     Public Overrides Property TransferedFrom_IsChecked As Boolean
         Get
@@ -166,63 +104,12 @@ Partial Public Class HireViewModel
         End Get
     End Property
 
-    Public Overrides ReadOnly Property TransferedFrom_ToolTip As String
-        Get
-            TransferedFrom_ToolTip = UserDefinedToolTip("TransferedFrom")
-            If TransferedFrom_ToolTip = "" Then
-                TransferedFrom_ToolTip = ""
-            End If
-        End Get
-    End Property
 #End Region
 
 
 #Region "LK VATCode Value"
 
-    Public Overrides Property VATCode As Guid?
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            ElseIf Not ItemModel Is Nothing Then
-                If ItemModel.VATCode.HasValue Then
-                    Return ItemModel.VATCode
-                Else
-                    Return Nothing
-                End If
-            ElseIf Not LKHireViewModel Is Nothing Then
-                ' When there is no ItemModel, the value comes from the lookup model's
-                ' "VATCode" entry.
-                Return LKHireViewModel.GetValue(Of Guid?)("VATCode")
-            Else
-                Return Nothing
-            End If
-        End Get
-        Set(value As Guid?)
-            If Not ItemModel Is Nothing Then
-                Dim OldValue As Guid? = ItemModel.VATCode
-                If ChangePropertyValue(ItemModel.VATCode, value, "VATCode") Then
-                    RaisePropertyChanged("VATCode")
-                    RaisePropertyChanged("VATCode_Visible")
-                    RaisePropertyChanged("VATCode_VATCodeLK")
-                End If
-                ItemModel.MarkAsModified()
-                If Attached Then
-                    ParentCollection.Modified = True
-                End If
-                Modified = True
-                PropertyModified("VATCode", OldValue, True)
-            End If
-        End Set
-    End Property
 
-    Public Overrides ReadOnly Property VATCode_Label As String
-        Get
-            VATCode_Label = ""
-            If UserGetLabelDsc("VATCode", VATCode_Label) = False Then
-                VATCode_Label = XperiosLanguage.GetLanguageString("VATCode", "VATCode")
-            End If
-        End Get
-    End Property
 
     Public Overrides Property VATCode_IsChecked As Boolean
         Get
@@ -246,84 +133,11 @@ Partial Public Class HireViewModel
         End Set
     End Property
 
-    Public Overrides ReadOnly Property VATCode_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("VATCode")
-                Case CheckVisibilityEnum.IsHidden
-                    VATCode_Visible = False
-                Case CheckVisibilityEnum.IsVisible
-                    VATCode_Visible = True
-                Case CheckVisibilityEnum.UseDefault
-                    If ViewMode = ViewModeEnum.View Then
-                        If VATCode.HasValue Then
-                            VATCode_Visible = True
-                        Else
-                            VATCode_Visible = False
-                        End If
-                    Else
-                        VATCode_Visible = True
-                    End If
-                Case Else
-                    VATCode_Visible = False
-            End Select
-        End Get
-    End Property
 
-    Public Overrides ReadOnly Property VATCode_ToolTip As String
-        Get
-            VATCode_ToolTip = UserDefinedToolTip("VATCode")
-            If VATCode_ToolTip = "" Then
-                VATCode_ToolTip = ""
-            End If
-        End Get
-    End Property
 #End Region
 
 #Region "VATRate Value"
-    ''' <summary>
-    ''' Unlike VATValue, VATRate is a Single, so fractional rates hold only Single precision.
-    ''' </summary>
-    Public Overrides Property VATRate As Single
-        Get
-            If Bootstrapper.IsDesignMode Then
-                ' Design mode returns 1 so the designer shows a non-zero rate. With neither an
-                ' ItemModel nor a lookup model, the rate is 0.
-                Return 1
-            ElseIf Not ItemModel Is Nothing Then
-                Return ItemModel.VATRate
-            ElseIf Not LKHireViewModel Is Nothing Then
-                Return LKHireViewModel.GetValue(Of Single)("VATRate")
-            Else
-                Return 0
-            End If
-        End Get
-        Set(value As Single)
-            If Not ItemModel Is Nothing Then
-                Dim OldValue As Single = ItemModel.VATRate
-                If ChangePropertyValue(ItemModel.VATRate, value, "VATRate") Then
-                    RaisePropertyChanged("VATRate")
-                    ' VATRate_Formatted depends on VATRate, so its binding must be refreshed
-                    ' as well.
-                    RaisePropertyChanged("VATRate_Formatted")
-                End If
-                ItemModel.MarkAsModified()
-                If Attached Then
-                    ParentCollection.Modified = True
-                End If
-                Modified = True
-                PropertyModified("VATRate", OldValue, True)
-            End If
-        End Set
-    End Property
 
-    Public Overrides ReadOnly Property VATRate_Label As String
-        Get
-            VATRate_Label = ""
-            If UserGetLabelDsc("VATRate", VATRate_Label) = False Then
-                VATRate_Label = XperiosLanguage.GetLanguageString("VATRate", "VATRate")
-            End If
-        End Get
-    End Property
 
     Public Overrides ReadOnly Property VATRate_Visible As Boolean
         Get
@@ -350,56 +164,10 @@ Partial Public Class HireViewModel
         End Get
     End Property
 
-    Public Overrides ReadOnly Property VATRate_ToolTip As String
-        Get
-            VATRate_ToolTip = UserDefinedToolTip("VATRate")
-            If VATRate_ToolTip = "" Then
-                VATRate_ToolTip = ""
-            End If
-        End Get
-    End Property
 #End Region
 
 #Region "VATValue Value"
-    Public Overrides Property VATValue As Decimal
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return 1
-            ElseIf Not ItemModel Is Nothing Then
-                Return ItemModel.VATValue
-            ElseIf Not LKHireViewModel Is Nothing Then
-                Return LKHireViewModel.GetValue(Of Decimal)("VATValue")
-            Else
-                Return 0
-            End If
-        End Get
-        Set(value As Decimal)
-            If Not ItemModel Is Nothing Then
-                Dim OldValue As Decimal = ItemModel.VATValue
-                If ChangePropertyValue(ItemModel.VATValue, value, "VATValue") Then
-                    RaisePropertyChanged("VATValue")
-                    ' VATValue_Formatted depends on VATValue, so its binding must be refreshed
-                    ' as well.
-                    RaisePropertyChanged("VATValue_Formatted")
-                End If
-                ItemModel.MarkAsModified()
-                If Attached Then
-                    ParentCollection.Modified = True
-                End If
-                Modified = True
-                PropertyModified("VATValue", OldValue, True)
-            End If
-        End Set
-    End Property
 
-    Public Overrides ReadOnly Property VATValue_Label As String
-        Get
-            VATValue_Label = ""
-            If UserGetLabelDsc("VATValue", VATValue_Label) = False Then
-                VATValue_Label = XperiosLanguage.GetLanguageString("VATValue", "VATValue")
-            End If
-        End Get
-    End Property
 
     Public Overrides ReadOnly Property VATValue_Visible As Boolean
         Get
@@ -425,14 +193,6 @@ Partial Public Class HireViewModel
         End Get
     End Property
 
-    Public Overrides ReadOnly Property VATValue_ToolTip As String
-        Get
-            VATValue_ToolTip = UserDefinedToolTip("VATValue")
-            If VATValue_ToolTip = "" Then
-                VATValue_ToolTip = ""
-            End If
-        End Get
-    End Property
 #End Region
 
 #Region "Formatted Values"
@@ -480,64 +240,16 @@ Partial Public Class HireViewModel
             End If
         End Set
     End Property
-    Public ReadOnly Property LKHireViewModel As LKHireViewModel
-        Get
-            ' CType returns Nothing when LKViewModel is Nothing. It throws when LKViewModel
-            ' holds a lookup view model of any other type.
-            Return CType(LKViewModel, LKHireViewModel)
-        End Get
-    End Property
 
 #End Region
 
 #Region "Initialisation And Setup"
-    Public Sub New(ParentCollection As HireViewModelCollection,
-                                  Attach As Boolean,
-                                  ItemModel As IBaseModel,
-                                  Optional LKViewModel As ILKBaseViewModel = Nothing,
-                                  Optional ComplexViewModel As Boolean = True)
-        MyBase.New()
-        ' ParentListCollection must be set before the Attach branch below, which adds this
-        ' item to ParentCollection.VmList.
-        Me.ParentListCollection = ParentCollection
-
-        Me.ItemModelBase = ItemModel
-        Me.LKViewModel = LKViewModel
-        Me.Attached = Attach
-        Me.ComplexViewModel = ComplexViewModel
-        If Attach = True Then
-            ' Once attached, property setters also flag ParentCollection.Modified.
-            Me.ParentCollection.VmList.Add(Me)
-        End If
-        ItemTypeDsc = "Hires"
-        ' The assignment collection is created before InitialiseViewModel runs, so it exists
-        ' by then.
-        HireAssignmentViewModelCollection = New HireAssignmentViewModelCollection(ParentUpdateableViewModel, ParentContainerViewModel, Me, True)
-        InitialiseViewModel()
-    End Sub
 
 #End Region
 
 #Region "Load Data Functions"
-    '========================================================================================
-    '== AsyncFunction Loads ItemModel only if model not already assigned                    ==
-    '== Returns true if a ItemModel was successfully assigned (or already assigned)        ==
-    '== otherwise false                                                                    ==
-    '========================================================================================
-    Public Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
-        Return Await GetItemAsync()
-    End Function
 
 
-    ''' <summary>
-    ''' The ID is read from this view model's own "ID" value. A mask of 0 is passed unless
-    ''' dependants are requested.
-    ''' </summary>
-    Public Overrides Async Function GetItemAsync(Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
-        Dim HireProxy As New HireProxy
-        Dim ReplyContext As ServerReplyContext = Await HireProxy.GetHireAsync(GetValue(Of Guid)("ID"), IncludeDependantsMask)
-        Return ReplyContext
-    End Function
     ''' <summary>
     ''' For an Integer parameter, Optional = Nothing means 0, so both overloads default to a
     ''' mask of 0.
@@ -548,20 +260,6 @@ Partial Public Class HireViewModel
     End Function
     Protected Friend Async Function GetLinkedTablesAsync() As Task(Of ServerReplyContext)
         Return Await LoadDependantsAsync()
-    End Function
-    Protected Overrides Async Function LoadLinkedTablesAsync() As Task(Of ServerReplyContext)
-        ' The collection is created here only if it was cleared after construction.
-        If HireAssignmentViewModelCollection Is Nothing Then
-            HireAssignmentViewModelCollection = New HireAssignmentViewModelCollection(Me.ParentUpdateableViewModel, ParentContainerViewModel, Me)
-        End If
-        ' An empty ServerReplyContext is returned when the assignments are already loaded.
-        Dim ReplyContext = New ServerReplyContext
-        If M_HireAssignmentCollectionLoaded = False Then
-            ' ItemModel must be loaded at this point, because its HireAssignmentCollection is
-            ' read.
-            ReplyContext = Await HireAssignmentViewModelCollection.LoadDataAsync(ItemModel.HireAssignmentCollection)
-        End If
-        Return ReplyContext
     End Function
 
 #End Region
@@ -606,17 +304,6 @@ Partial Public Class HireViewModel
 
 
 #Region "Load LK ViewModel"
-    ''' <summary>
-    ''' The lookup view model starts with an empty LKHireModel. LoadLookupsAsync fills it later.
-    ''' </summary>
-    Protected Overrides Sub InitLookupViewModel()
-        Dim MyLK As New LKHireViewModel
-        MyLK.LKHireModel = New LKHireModel
-        LKViewModel = MyLK
-    End Sub
-    Public Overrides Async Function LoadLookupsAsync() As Task(Of Boolean)
-        Return Await MyBase.LoadLookupsAsync()
-    End Function
 
 
 #End Region
@@ -699,70 +386,7 @@ Partial Public Class HireViewModel
         End Get
     End Property
 
-    <VSEditor("tblAcademicYear", "AcademicYearDsc", MaxLength:=50)>
-    Public ReadOnly Property AcademicYear_AcademicYearDsc As String
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return "(AcademicYearDsc Value)"
-            Else
-                Dim vm As LKAcademicYearViewModel = AcademicYear_AcademicYearLK
-                If vm Is Nothing Then Return Nothing
-                Return vm.AcademicYearDsc
 
-            End If
-        End Get
-    End Property
-    Public ReadOnly Property AcademicYear_AcademicYearDsc_Label As String
-        Get
-            AcademicYear_AcademicYearDsc_Label = ""
-            ' The user label key carries the AcademicYear_ prefix, but the language key does
-            ' not.
-            If UserGetLabelDsc("AcademicYear_AcademicYearDsc", AcademicYear_AcademicYearDsc_Label) = False Then
-                AcademicYear_AcademicYearDsc_Label = XperiosLanguage.GetLanguageString("AcademicYearDsc", "Academic Year")
-            End If
-        End Get
-    End Property
-    Public ReadOnly Property AcademicYear_AcademicYearDsc_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("AcademicYear_AcademicYearDsc")
-                Case CheckVisibilityEnum.IsHidden
-                    Return False
-                Case CheckVisibilityEnum.IsVisible
-                    Return True
-                Case CheckVisibilityEnum.UseDefault
-                    If ViewMode = ViewModeEnum.View Then
-                        ' In VB, Nothing = "" is True, so a missing lookup also hides the
-                        ' field in View mode.
-                        If AcademicYear_AcademicYearDsc = "" Then
-                            Return False
-
-                        Else
-                            Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
-
-    <VSEditor("tblAcademicYear", "AcademicYearNo")>
-    Public ReadOnly Property AcademicYear_AcademicYearNo As Integer
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return 1
-            Else
-                Dim vm As LKAcademicYearViewModel = AcademicYear_AcademicYearLK
-                ' Nothing converts to 0 for an Integer, so a missing lookup gives 0, not an
-                ' error.
-                If vm Is Nothing Then Return Nothing
-                Return vm.AcademicYearNo
-
-            End If
-        End Get
-    End Property
 
 #End Region
 

@@ -1,6 +1,5 @@
 Imports Tortenix.Xperios.Core
 Partial Public Class HireViewModel
-    Inherits PupilActivityViewModel
 
 #Region "CUSTOM CODE"
 
@@ -50,21 +49,6 @@ Partial Public Class HireViewModel
         End Get
     End Property
 
-    ''' <summary>
-    ''' The attribute ties this value to tblContact.Mobile1 with a 20-character limit. Keep it in
-    ''' step with the column if the column changes.
-    ''' </summary>
-    <VSEditor("tblContact", "Mobile1", MaxLength:=20)>
-    Public ReadOnly Property Debtor_Mobile1 As String
-        Get
-            ' The non-empty placeholder keeps the field visible in View mode at design time,
-            ' because the matching _Visible property hides "" there.
-            If (Bootstrapper.IsDesignMode) Then Return "(Mobile1 Value)"
-            ' The ?. read means a hire with no debtor lookup yields Nothing rather than throwing,
-            ' and that Nothing counts as empty in Debtor_Mobile1_Visible.
-            Return Debtor_DebtorLK?.Mobile1
-        End Get
-    End Property
     Public ReadOnly Property Debtor_Mobile1_Label As String
         Get
             Dim result As String = ""
@@ -91,13 +75,6 @@ Partial Public Class HireViewModel
         End Get
     End Property
 
-    <VSEditor("tblContact", "LandLine1", MaxLength:=20)>
-    Public ReadOnly Property Debtor_LandLine1 As String
-        Get
-            If (Bootstrapper.IsDesignMode) Then Return "(LandLine1 Value)"
-            Return Debtor_DebtorLK?.LandLine1
-        End Get
-    End Property
     Public ReadOnly Property Debtor_LandLine1_Label As String
         Get
             Dim result As String = ""
@@ -124,15 +101,6 @@ Partial Public Class HireViewModel
         End Get
     End Property
 
-    <VSEditor("tblContact", "ZendevioContactID")>
-    Public ReadOnly Property Debtor_ZendevioContactID As Guid?
-        Get
-            ' At design time a non-Nothing Guid is returned so that the Is Nothing check in
-            ' Debtor_ZendevioContactID_Visible shows the field.
-            If (Bootstrapper.IsDesignMode) Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Return Debtor_DebtorLK?.ZendevioContactID
-        End Get
-    End Property
     Public ReadOnly Property Debtor_ZendevioContactID_Label As String
         Get
             Dim result As String = ""
@@ -162,13 +130,6 @@ Partial Public Class HireViewModel
         End Get
     End Property
 
-    <VSEditor("tblContact", "BlockAllCommunication")>
-    Public ReadOnly Property Debtor_BlockAllCommunication As Boolean
-        Get
-            If (Bootstrapper.IsDesignMode) Then Return False
-            Return Debtor_DebtorLK?.BlockAllCommunication
-        End Get
-    End Property
     Public ReadOnly Property Debtor_BlockAllCommunication_Label As String
         Get
             Dim result As String = ""

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class HireViewModelCollection
-    Inherits ViewModelCollectionBase(Of HireViewModel, HireModel)
 
     ''' <summary>
     ''' Loads hires for one pupil. ClearList defaults to False, so the current list is cleared first

@@ -9,7 +9,6 @@ Imports Tortenix.Xperios.ViewModels.ColumnSortDescription
 
 
 Partial Public Class HireViewModelCollection
-    Inherits ListBaseViewModel
 
 #Region "Load Methods"
 

@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Core
 
 Partial Public Class HireViewModelCollection
-    Inherits ViewModelCollection(Of HireViewModel)
 
     'Lookups
     Public Async Function GetLookupByBursary2Async(ByVal Bursary2 As Guid, Optional ByVal ClearList As Boolean = True) As Task(Of ServerReplyContext)

@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class HireViewModelCollection
-    Inherits TortenixViewModelCollectionBase(Of HireViewModel)
 
 #Region "Lookup Methods"
     ''' <summary>

@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class HireViewModelCollection
-	Inherits ViewModelCollectionBase
 
 #Region "GetLookupByX Functions"
 

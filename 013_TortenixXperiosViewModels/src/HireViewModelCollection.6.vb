@@ -6,7 +6,7 @@ Imports Tortenix.Xperios.Core.Interfaces.ViewModels
 Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
-Partial Public Class HireViewModelCollection : Inherits ObservableCollectionBase(Of IPupilActivityViewModel)
+Partial Public Class HireViewModelCollection
 
 #Region "Lookup by Foreign Keys"
 

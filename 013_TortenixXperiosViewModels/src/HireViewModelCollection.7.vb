@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class HireViewModelCollection
-    Inherits ViewModelCollectionBase
 
     Public Async Function GetLookupByStatusAsync(Status As String, Optional ClearList As Boolean = True) As Task(Of ServerReplyContext)
 

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class HireViewModelCollection
-    Inherits ViewModelCollectionBase(Of HireViewModel, HireModel)
 
     ''' <summary>
     ''' All five loaders follow the same steps: a new HireProxy for each call using UseMaster, load

@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports System.Text.Json
 
 Partial Public Class HireViewModelCollection
-    Inherits ViewModelCollection(Of HireViewModel, HireModel)
 
 #Region "GetItemsBy... Additional Methods"
 

@@ -1,5 +1,4 @@
 Partial Public Class IssueViewModelCollection
-    Inherits ListBaseViewModelCollection(Of IssueViewModel)
 
     Public Async Function LoadDependantListAsync(ItemList As List(Of Models.IssueModel)) As Task
         For Each item As Models.IssueModel In ItemList

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class IssueViewModelCollection
-    Inherits ListBaseViewModelCollection(Of IssueViewModel)
 
 #Region "Lookups Methods"
     ''' <summary>

@@ -2,7 +2,6 @@ Imports System.Collections.ObjectModel
 Imports Tortenix.Xperios.Core
 
 Partial Public Class IssueViewModelCollection
-    Inherits ListBaseViewModelCollection(Of IssueViewModel)
 
     ''' <summary>
     ''' Dispatches a command by name. Every recognised name returns a reply of True, even those that

@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class IssueViewModelCollection
-    Inherits ListBaseViewModelCollection(Of IssueViewModel)
 
     Private Async Function CalculatedStatisticsAsync() As Task
         ' The results are cached, and later calls return at once until StatisticsCalculated is

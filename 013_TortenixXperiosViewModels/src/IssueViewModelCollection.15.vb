@@ -10,7 +10,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class IssueViewModelCollection
-  Inherits ListBaseViewModelCollection(Of IssueViewModel)
 
 #Region "Properties and Variables relating to the Solutions Tab"
 

@@ -9,7 +9,6 @@ Imports Tortenix.Xperios.Core.DataEnums
 Imports SkiaSharp
 
 Partial Public Class IssueViewModelCollection
-    Inherits ListBaseViewModelCollection(Of IssueViewModel)
 
     Enum QueryModeEnum
         AssistanceNewIssue = 0

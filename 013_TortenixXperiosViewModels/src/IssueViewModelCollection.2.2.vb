@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class IssueViewModelCollection
-    Inherits ListBaseViewModelCollection(Of IssueViewModel)
 
     Public Async Function UpdateListAsync(Optional ObjectStateAction As Core.DataEnums.ObjectStateActionEnum = Core.DataEnums.ObjectStateActionEnum.UseBaseModelState) As Task(Of Core.ServerReplyContext)
         Dim Srep As New Core.ServerReplyContext()

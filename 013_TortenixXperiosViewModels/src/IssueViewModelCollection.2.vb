@@ -26,7 +26,6 @@ Imports VelneNor.SDKCore
 #End Region
 
 Partial Public Class IssueViewModelCollection
-    Inherits ListBaseViewModelCollection(Of IssueViewModel)
 
 #Region "... Properties ...."
 

@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.Core.DataEnums
 
 
 Partial Public Class IssueViewModelCollection
-    Inherits ListBaseViewModelCollection(Of IssueViewModel)
 #Region "Properties"
 #Region "New Issue"
 

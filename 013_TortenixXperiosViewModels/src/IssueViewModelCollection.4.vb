@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Client.WebClientSN
 
 
 Partial Public Class IssueViewModelCollection
-    Inherits ListBaseViewModelCollection(Of IssueViewModel)
 
 
 #Region "Properties"

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class IssueViewModelCollection
-	Inherits ListBaseViewModelCollection(Of Tortenix.Xperios.ViewModels.IssueViewModel)
 
 	''' <summary>
 	''' Fetches one issue, loads its data and makes it the current list item. On failure the

@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.Models
 Imports SkiaSharp
 
 Partial Public Class IssueViewModelCollection
-	Inherits ListBaseViewModelCollection(Of IssueViewModel)
 
 #Region "LookupLoader"
 	#Region "Issue Team"

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class IssueViewModelCollection
-    Inherits ListBaseViewModelCollection(Of IssueViewModel)
     ''' <summary>
     ''' Loads one page of issues, with archived ones only when XperiosViewModel.IncludeArchive is
     ''' set. Unlike the filtered loads, this never loads lookups.

@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Models
 
 Partial Public Class IssueViewModelCollection
 
-  Inherits ListBaseViewModelCollection(Of IssueViewModel)
 
 #Region "MODEL COLLECTIONS : GET ITEMS BY TARGET"
 

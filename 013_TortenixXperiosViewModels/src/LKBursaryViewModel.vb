@@ -118,7 +118,7 @@ Public Class LKBursaryViewModelCollection
 
 End Class
 
-Public Class LKBursaryViewModel
+Public Partial Class LKBursaryViewModel
     Inherits LKBaseViewModel
     Implements ILKBursaryViewModel
 

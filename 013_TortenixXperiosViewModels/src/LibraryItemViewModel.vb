@@ -10,7 +10,7 @@ Imports System.IO
 ''' is loaded, and falls back to the lookup view model before that. It also handles the resource
 ''' file upload, download links, and the Library, Category and Section pick lists.
 ''' </summary>
-Public Class LibraryItemViewModel
+Public Partial Class LibraryItemViewModel
     Inherits RecordCardBaseViewModel(Of LibraryItemModel)
 
 #Region "Base Code"

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Core
 
 Partial Class MessageContentTemplateViewModel
-    Inherits RecordCardBaseViewModel(Of MessageContentTemplateModel)
 
 #Region "Methods"
 

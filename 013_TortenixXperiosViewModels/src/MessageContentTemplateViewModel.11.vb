@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class MessageContentTemplateViewModel
-  Inherits RecordCardBaseViewModel(Of MessageContentTemplateModel)
 
   Public Async Function UpdateLKDataAsync(MessageContentTemplateProxy As MessageContentTemplateProxy) As Task
 

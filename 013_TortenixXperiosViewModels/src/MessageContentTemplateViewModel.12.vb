@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports HtmlAgilityPack
 
 Partial Public Class MessageContentTemplateViewModel
-    Inherits RecordCardBaseViewModel(Of Models.MessageContentTemplateModel)
 
     Public Overrides Async Function ProcessCommandAsync(Param As Object) As Task(Of CommandReplyContext)
 

@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Interfaces.ViewModels
 
 Partial Public Class MessageContentTemplateViewModel
-    Inherits RecordCardBaseViewModel(Of MessageContentTemplateModel)
 
     'Properties of MessageContentTemplateViewModel
     '---------------------------------------------

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Models.TortenixCoreEnums
 Partial Public Class MessageContentTemplateViewModel
-	Inherits RecordCardBaseViewModel(Of MessageContentTemplateModel)
 
 
 	''' <summary>

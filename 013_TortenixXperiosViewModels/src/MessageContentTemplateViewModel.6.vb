@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Models
 
 
 Partial Public Class MessageContentTemplateViewModel
-    Inherits RecordCardBaseViewModel(Of MessageContentTemplateModel)
 
     Public ReadOnly Property ServiceType_BookingType_Visible As Boolean
         Get

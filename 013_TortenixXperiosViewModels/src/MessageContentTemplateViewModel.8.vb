@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 Partial Public Class MessageContentTemplateViewModel
-    Inherits RecordCardBaseViewModel(Of MessageContentTemplateModel)
 
 #Region " Service Type Setup (Section) "
 

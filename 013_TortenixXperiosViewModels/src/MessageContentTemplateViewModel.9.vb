@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public Class MessageContentTemplateViewModel
-    Inherits RecordCardBaseViewModel(Of Models.MessageContentTemplateModel)
 
     Public ReadOnly Property ServiceType_SLABased_Visible As Boolean
         Get

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Models
 Imports [Default]
 
 Partial Public Class ParameterPortalViewModel
-    Inherits RecordCardBaseViewModel(Of ParameterPortalModel)
 
 #Region "Standard Methods"
 

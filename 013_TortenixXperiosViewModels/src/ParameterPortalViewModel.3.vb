@@ -1,13 +1,7 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public Class ParameterPortalViewModel
-	Inherits RecordCardBaseViewModel(Of Global.Tortenix.Xperios.Models.ParameterPortalModel)
 
-	''' <summary>
-	''' A plain auto-property, not read from or written to ItemModel. Setting it raises no change
-	''' notification and calls no PropertyModified.
-	''' </summary>
-	Public Property ParameterPortal As Guid
 
 	Public ReadOnly Property ParameterPortal_ToolTip As String
 		Get

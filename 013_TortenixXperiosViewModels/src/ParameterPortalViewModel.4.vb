@@ -7,7 +7,7 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
-Partial Public Class ParameterPortalViewModel : Inherits RecordCardBaseViewModel(Of ParameterPortalModel)
+Partial Public Class ParameterPortalViewModel
 
     Public ReadOnly Property Theme_Font_Label As String
         Get

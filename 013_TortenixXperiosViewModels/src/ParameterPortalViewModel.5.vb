@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Models
 Imports SkiaSharp
 
 Partial Public Class ParameterPortalViewModel
-  Inherits RecordCardBaseViewModel(Of ParameterPortalModel)
 
   Public Property FooterHTMLModified As Boolean
     Get

@@ -12,7 +12,6 @@ Imports Azure.Storage.Blobs
 Imports Azure.Storage.Blobs.Models
 
 Partial Public Class ParameterPortalViewModel
-    Inherits RecordCardBaseViewModel(Of ParameterPortalModel)
 
 #Region "User Code Save & Delete Overrides"
 

@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ParameterPortalViewModel
-    Inherits RecordCardBaseViewModel(Of ParameterPortalModel)
 
     ''' <summary>
     ''' Media is written only after the record's own update has run, and that step's result

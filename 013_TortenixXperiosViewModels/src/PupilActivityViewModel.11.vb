@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public MustInherit Class PupilActivityViewModel
-    Inherits ListModifyItemBaseViewModel
     Implements IPupilActivityViewModel
 
 

@@ -5,7 +5,6 @@ Imports Microsoft.VisualBasic.CompilerServices.ProjectData
 #End Region
 
 Partial Public MustInherit Class PupilActivityViewModel
-    Inherits ListModifyItemBaseViewModel
     Implements IPupilActivityViewModel
 
 

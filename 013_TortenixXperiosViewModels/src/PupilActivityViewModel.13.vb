@@ -12,7 +12,6 @@ Imports VelneNor.SDKCore.Responses
 #Region "Diary"
 
 Partial Public MustInherit Class PupilActivityViewModel
-    Inherits ListModifyItemBaseViewModel
     Implements IPupilActivityViewModel
 
     ''' <summary>

@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public MustInherit Class PupilActivityViewModel
-    Inherits ListModifyItemBaseViewModel
     Implements IPupilActivityViewModel
 
 #Region " Properties "
@@ -131,7 +130,6 @@ Partial Public MustInherit Class PupilActivityViewModel
     Public Overridable ReadOnly Property DepositDate_Label() As String
 
 
-    Public Overridable ReadOnly Property DepositDate_Visible() As Boolean
 
     Public Overridable ReadOnly Property DepositDate_ToolTip() As String
 
@@ -144,7 +142,6 @@ Partial Public MustInherit Class PupilActivityViewModel
     Public Overridable ReadOnly Property DepositHeld_Label() As String
 
 
-    Public Overridable ReadOnly Property DepositHeld_Visible() As Boolean
 
 
     Public Overridable ReadOnly Property DepositHeld_ToolTip() As String

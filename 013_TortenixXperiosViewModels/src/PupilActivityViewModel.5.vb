@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public MustInherit Class PupilActivityViewModel
-    Inherits ListModifyItemBaseViewModel
     Implements IPupilActivityViewModel
 
 

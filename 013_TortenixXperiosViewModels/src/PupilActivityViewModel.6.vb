@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public MustInherit Class PupilActivityViewModel
-    Inherits ListModifyItemBaseViewModel
     Implements IPupilActivityViewModel
 
 #Region "Pro-Forma Terms"

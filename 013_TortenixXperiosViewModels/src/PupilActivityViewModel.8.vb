@@ -7,7 +7,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.ViewModels.TortenixCoreEnums
 
 Partial Public MustInherit Class PupilActivityViewModel
-    Inherits ListModifyItemBaseViewModel
     Implements IPupilActivityViewModel
 
 #Region "Visibility Check"

@@ -1,6 +1,5 @@
 Imports System.ComponentModel
 Partial Public MustInherit Class PupilActivityViewModel
-    Inherits ListModifyItemBaseViewModel
     Implements IPupilActivityViewModel
 
     ''' <summary>

@@ -1,5 +1,4 @@
 Partial Public MustInherit Class PupilActivityViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "Properties for Discount"
 
@@ -951,7 +950,6 @@ Partial Public MustInherit Class PupilActivityViewModel
 
 #Region "Properties for Term1InvoiceLineID"
 
-    Public Overridable ReadOnly Property Term1InvoiceLineID As System.Nullable(Of System.Guid)
 
 #End Region
 

@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.Models
 Imports SkiaSharp
 
 Partial Public Class PupilActivityViewModel
-    Inherits ListBaseViewModelCollection(Of IPupilActivityViewModel)
     Implements IPupilActivityViewModelCollection
     Implements IActivityClientViewModel
     Implements IExcelViewModel

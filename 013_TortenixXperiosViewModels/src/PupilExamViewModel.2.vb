@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Core
 
 Partial Public Class PupilExamViewModel
-    Inherits ListModifyItemBaseViewModel
 
 
   ''' <summary>

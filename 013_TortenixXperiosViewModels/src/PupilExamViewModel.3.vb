@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Models
 
 
 Partial Public Class PupilExamViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' Each field of the linked pupil has a value property, a _Label and a _Visible, and text

@@ -4,7 +4,6 @@ Imports System.Threading
 Imports Tortenix.Xperios.Core
 
 Partial Public Class PupilExamViewModel
-    Inherits ListModifyItemBaseViewModel
 
 
     ''' <summary>

@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports System.Xml.Schema
 
 Partial Public Class PupilExamViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' Visibility is resolved in a fixed order. An explicit user Hide or Show wins. Only when

@@ -10,7 +10,6 @@ Imports Tortenix.Xperios.Models
 Imports System.Threading
 
 Partial Public Class PupilExamViewModel
-    Inherits Tortenix.Xperios.ViewModels.ListModifyItemBaseViewModel
 #Region "Child Lookup Columns"
 
 #Region "Parent: tblPupil"

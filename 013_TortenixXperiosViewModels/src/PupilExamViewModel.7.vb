@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class PupilExamViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' The attribute names the tblTeacher column this read-only value mirrors, with a MaxLength of

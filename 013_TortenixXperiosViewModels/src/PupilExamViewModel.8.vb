@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public Class PupilExamViewModel
-    Inherits Tortenix.Xperios.Core.ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' Each visibility getter maps the user code's answer for its field onto a Boolean. Hide

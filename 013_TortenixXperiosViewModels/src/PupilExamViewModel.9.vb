@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class PupilExamViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "Propertys passthrough TeacherID_"
 

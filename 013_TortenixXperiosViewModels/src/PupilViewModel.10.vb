@@ -15,7 +15,6 @@ Imports Tortenix.Xperios.ViewModels.ViewSections
 Imports SkiaSharp
 
 Partial Public Class PupilViewModel
-    Inherits RecordCardBaseViewModel(Of PupilModel)
     Implements IContactTypeViewModel, IPupilActivityParentViewModel, IActivityClientViewModel
 
 #Region "Fields -- LKContact2 -- ActiveToDate"

@@ -5,7 +5,6 @@ Imports System.Runtime.CompilerServices
 Imports System.Text.Json
 
 Partial Public Class PupilViewModel
-    Inherits RecordCardBaseViewModel(Of Global.Tortenix.Xperios.Models.PupilModel)
 
 #Region "Contact2ID_CentreArchive_Contact2ID"
 #Region "Contact2ID_CentreArchive_Label"

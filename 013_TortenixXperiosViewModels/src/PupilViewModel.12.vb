@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class PupilViewModel
-    Inherits RecordCardBaseViewModel(Of PupilModel)
     Implements IContactTypeViewModel
     Implements IPupilActivityParentViewModel
     Implements IActivityClientViewModel

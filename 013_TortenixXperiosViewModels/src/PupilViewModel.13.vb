@@ -9,7 +9,6 @@ Imports Tortenix.Xperios.Models.MetaData
 Imports Tortenix.Xperios.Models.XperiosEnums
 
 Partial Public Class PupilViewModel
-    Inherits RecordCardBaseViewModel(Of PupilModel)
     Implements IContactTypeViewModel, IPupilActivityParentViewModel, IActivityClientViewModel
 
     ''' <summary>

@@ -8,7 +8,6 @@ Imports Tortenix.Xperios.Models
 #End Region
 
 Partial Public Class PupilViewModel
-    Inherits RecordCardBaseViewModel(Of PupilModel)
     Implements IContactTypeViewModel
     Implements IPupilActivityParentViewModel
     Implements IActivityClientViewModel

@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports VelneNor
 
 Partial Public Class PupilViewModel
-    Inherits RecordCardBaseViewModel(Of PupilModel)
     Implements IContactTypeViewModel
     Implements IPupilActivityParentViewModel
     Implements IActivityClientViewModel
@@ -54,15 +53,6 @@ Partial Public Class PupilViewModel
 
     End Function
 
-    Public Overrides Async Function AfterGetItemAsync() As Task(Of ServerReplyContext)
-        Dim rc As ServerReplyContext
-        ' Schools are loaded before the base step runs.
-        rc = Await Me.LoadPupilSchoolsAsync
-
-        rc = Await MyBase.AfterGetItemAsync()
-
-        Return rc
-    End Function
 
 
     Public Overrides Async Function AfterUpdateProcessUserCodeAsync() As Task(Of ServerReplyContext)
@@ -111,55 +101,7 @@ Partial Public Class PupilViewModel
 
     End Function
 
-    Public Overrides Async Function SetDefaultsAsync() As Task(Of Boolean)
-        ' Clears the collections and their loaded flags so a new record loads its lists again
-        ' when its tabs are opened.
-        Me.AuditionApplicantViewModelCollection = Nothing
-        Me.EventDelegateViewModelCollection = Nothing
-        Me.ExamSessionApplicantViewModelCollection = Nothing
-        Me.StudyMemberViewModelCollection = Nothing
-        Me.ExamRecordViewModelCollection = Nothing
-        Me.ExamRecordLoaded = False
-        Me.ApplicantsLoaded = False
 
-        'always individial
-        Me.ContactViewModel.ZendevioContactModel = Nothing
-        ' A pupil is always an individual, so the school contact link is cleared.
-        Me.ContactViewModel.Individual = True
-        Return Await MyBase.SetDefaultsAsync()
-
-    End Function
-
-    Public Overrides Async Function ProcessCommandAsync(Param As Object) As Task(Of CommandReplyContext)
-
-        Dim ocrc As CommandReplyContext
-        Dim tString As String
-
-        ocrc = Await MyBase.ProcessCommandAsync(Param)
-
-        ' The study member step runs only after the base command succeeds.
-        If ocrc.Success Then
-            tString = TryCast(Param, String)
-
-            If Not tString Is Nothing Then
-                Select Case tString
-                    Case "AddStudyMember" 'we now have the full Pupil object
-                        Dim vm As ViewModelBase
-
-                        vm = Await Me.PupilActivityViewModelCollection.NewViewModelByTypeAsync(DataEnums.ItemTypeEnum.StudyMember)
-                        ' Links the new study member to the group the activity list is
-                        ' filtered by.
-                        vm.StudyMemberViewModel.CurrentStudyGroupViewModel = Me.PupilActivityViewModelCollection.FilterByViewModel
-
-
-                End Select
-
-            End If
-
-        End If
-
-        Return ocrc
-    End Function
 
 
 End Class

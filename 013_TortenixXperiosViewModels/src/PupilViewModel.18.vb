@@ -1,5 +1,4 @@
 Partial Public Class PupilViewModel
-    Inherits RecordCardBaseViewModel(Of Models.PupilModel)
     Implements IContactTypeViewModel, IPupilActivityParentViewModel, IActivityClientViewModel
 
 #Region "Methods"

@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class PupilViewModel
-    Inherits RecordCardBaseViewModel(Of PupilModel)
     Implements IContactTypeViewModel
     Implements IPupilActivityParentViewModel
     Implements IActivityClientViewModel

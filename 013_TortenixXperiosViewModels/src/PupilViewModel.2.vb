@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.Core
 Imports System.Delegate
 Imports System.Collections.Concurrent
 Partial Public Class PupilViewModel
-    Inherits RecordCardBaseViewModel(Of Models.PupilModel)
     Implements IContactTypeViewModel, IPupilActivityParentViewModel, IActivityClientViewModel
 
     <VSEditor("tblPupil", "ConsentDate4")> _

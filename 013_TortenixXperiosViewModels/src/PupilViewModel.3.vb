@@ -5,7 +5,6 @@ Imports System.Text.Json.Serialization
 Imports VelneNor.SDK
 
 Partial Public Class PupilViewModel
-    Inherits RecordCardBaseViewModel(Of PupilModel)
     Implements IContactTypeViewModel, IPupilActivityParentViewModel, IActivityClientViewModel
 
 #Region "Properties"

@@ -5,7 +5,6 @@ Imports System.ComponentModel
 
 
 Partial Public Class PupilViewModel
-    Inherits RecordCardBaseViewModel(Of PupilModel)
     Implements IContactTypeViewModel, IActivityClientViewModel, IPupilActivityParentViewModel
 
 #Region "Fields"

@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Models
 Imports System.ComponentModel
 
 Partial Public Class PupilViewModel
-	Inherits ViewModels.RecordCardBaseViewModel(Of PupilModel)
 	Implements IContactTypeViewModel, IPupilActivityParentViewModel, IActivityClientViewModel
 
 #Region "Contact1ID_BusinessType"

@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Core
 
 Partial Public Class PupilViewModel
-    Inherits RecordCardBaseViewModel(Of PupilModel)
     Implements IPupilActivityParentViewModel
     Implements IContactTypeViewModel
     Implements IActivityClientViewModel

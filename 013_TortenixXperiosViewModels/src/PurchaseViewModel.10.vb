@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class PurchaseViewModel
-	Inherits ListModifyItemBaseViewModel
 
        ''' <summary>
        ''' VSEditor ties this property to column LandLine1 of tblContact. The MaxLength of 20 sits

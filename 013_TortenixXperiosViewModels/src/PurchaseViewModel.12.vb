@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public Class PurchaseViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' This part of PurchaseViewModel shows fields from two invoice-line lookups,

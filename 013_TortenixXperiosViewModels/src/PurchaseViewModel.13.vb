@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.Proxy
 Imports Tortenix.Xperios.Proxy.Impl
 
 Partial Public Class PurchaseViewModel
-    Inherits ListModifyItemBaseViewModel
 
     '    ' --- Bursary2Amt ---
 

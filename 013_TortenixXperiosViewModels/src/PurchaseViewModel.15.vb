@@ -7,7 +7,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class PurchaseViewModel
-	Inherits Tortenix.Xperios.Core.ListModifyItemBaseViewModel
 
 	Public ReadOnly Property Term3InvoiceLineID_ServiceType_Visible As Boolean
 		Get

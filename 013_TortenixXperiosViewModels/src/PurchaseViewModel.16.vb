@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public Class PurchaseViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "Additional extra fields from joins"
 

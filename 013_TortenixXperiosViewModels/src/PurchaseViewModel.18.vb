@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Proxy
 Imports Tortenix.Xperios.ViewModels.ifaces
 
 Partial Public Class PurchaseViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region " Properties "
 

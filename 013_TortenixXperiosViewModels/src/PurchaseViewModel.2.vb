@@ -1,5 +1,4 @@
 Partial Public Class PurchaseViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "Purchase Specific Field Properties"
 

@@ -8,7 +8,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class PurchaseViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "Term6InvoiceLine Fields - Secondary Table 'InvoiceLineID'"
 

@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class PurchaseViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "Derived From DLInvoiceLineLK"
     <VSEditor("tblDLInvoiceLine", "ActivityRate")> Public ReadOnly Property Term6InvoiceLineID_ActivityRate As Guid?

@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.ViewModels.PurchaseViewModel
 Imports System.ComponentModel
 
 Partial Public Class PurchaseViewModel
-    Inherits ListModifyItemBaseViewModel
 
 
 #Region "Pupil Fields"

@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class PurchaseViewModel
-    Inherits Xperios.Core.ListModifyItemBaseViewModel
 
 
 #Region "Fields by Group"

@@ -10,7 +10,6 @@ Imports Tortenix.Xperios.Enterprise
 Imports Tortenix.Xperios.Models
 
 Partial Public Class PurchaseViewModel
-	Inherits ListModifyItemBaseViewModel
 
 #Region "tblServiceType Properties "
 

@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class PurchaseViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' Read-only view of the chosen service type's settings. Each setting has a value property, a

@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Core.XperiosLanguage
 Imports Tortenix.Xperios.Models
 
 Partial Public Class PurchaseViewModel
-    Inherits ListModifyItemBaseViewModel
 
    Public ReadOnly Property ResourceGroup_ToolTip As String
       Get

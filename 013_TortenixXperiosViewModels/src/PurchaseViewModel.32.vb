@@ -7,7 +7,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class PurchaseViewModel
-    Inherits ListModifyItemBaseViewModel
     ''' <summary>
     ''' Fills each lookup list in turn, one server call at a time. Only the first call loads
     ''' anything; every call still runs LoadLookupsCompletedAsync.

@@ -3,7 +3,6 @@ Imports System.Text.RegularExpressions
 Imports Tortenix.Xperios.Core
 
 Partial Public Class PurchaseViewModel
-    Inherits ListModifyItemBaseViewModel
 
 
 #Region "AcademicYear"

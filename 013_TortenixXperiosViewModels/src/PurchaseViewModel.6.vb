@@ -14,7 +14,6 @@ Imports SkiaSharp
 Imports VelneNor
 
 Partial Public Class PurchaseViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' Partial view-model part for the activity-rate details on the purchase screen. Each

@@ -5,7 +5,6 @@ Imports VelneNor.SDKCore
 Imports VelneNor.SDKCore.Enumerations
 
 Partial Public Class PurchaseViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "Methods"
 

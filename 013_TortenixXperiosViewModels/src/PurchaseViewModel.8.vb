@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class PurchaseViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' Each debtor field comes as a value, a _Label, a _Formatted and a _Visible property. All of

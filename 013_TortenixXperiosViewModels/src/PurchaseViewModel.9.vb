@@ -8,7 +8,6 @@ Imports System.ComponentModel
 
 
 Partial Public Class PurchaseViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "Entity Properties"
 #Region "LKDebtor - -  "

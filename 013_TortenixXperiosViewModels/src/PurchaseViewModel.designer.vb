@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class PurchaseViewModel
-    Inherits Tortenix.Xperios.Core.ListModifyItemBaseViewModel
 
         Public ReadOnly Property Term3InvoiceLineID_Bursary1_Visible As Boolean
             Get

@@ -7,7 +7,6 @@ Imports Tortenix.Xperios.Models
 Imports System.Text.Json
 
 Partial Public Class RemissionViewModel
-    Inherits RecordCardBaseViewModel(Of RemissionModel)
 
 #Region "Data Fields"
 

@@ -10,7 +10,6 @@ Imports Tortenix.Xperios.Models
 Imports VelneNor.SDKCore
 
 Partial Public Class RemissionViewModel
-    Inherits RecordCardBaseViewModel(Of RemissionModel)
 
 
     ''' <summary>

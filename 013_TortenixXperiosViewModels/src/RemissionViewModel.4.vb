@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class RemissionViewModel
-    Inherits RecordCardBaseViewModel(Of RemissionModel)
 
 #Region "ServiceType_DelegateType3"
     ''' <summary>

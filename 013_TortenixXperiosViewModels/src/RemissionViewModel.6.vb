@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class RemissionViewModel
-    Inherits RecordCardBaseViewModel(Of RemissionModel)
 
     ''' <summary>
     ''' Each service-type setting is a read-only mirror of the selected ServiceType_ServiceTypeLK

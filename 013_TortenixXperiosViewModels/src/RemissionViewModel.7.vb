@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class RemissionViewModel
-    Inherits RecordCardBaseViewModel(Of RemissionModel)
 
 #Region "Fields"
 

@@ -6,7 +6,6 @@ Imports System.Threading.Tasks
 Imports Tortenix.Xperios.Client
 
 Partial Public Class RemissionViewModel
-	Inherits RecordCardBaseViewModel(Of RemissionModel)
 
 
        Public Overrides Async Function SaveDataAsync() As Task(Of ServerReplyContext)

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class RemissionViewModel
-    Inherits RecordCardBaseViewModel(Of RemissionModel)
 
 #Region "Lookup Methods"
     ''' <summary>

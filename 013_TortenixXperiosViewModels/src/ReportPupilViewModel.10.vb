@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports System.ComponentModel
 
 Partial Public Class ReportPupilViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "---------------------------------------- Useful Lookups ------------------------------------------------------"
 

@@ -11,7 +11,6 @@ Imports Tortenix.Xperios.Models
 
 
 Partial Public Class ReportPupilViewModel
-    Inherits ListModifyItemBaseViewModel
 
 
     ''' <summary>

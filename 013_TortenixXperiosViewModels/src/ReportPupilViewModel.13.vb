@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ReportPupilViewModel
-  Inherits ListModifyItemBaseViewModel
 
 #Region "Properties"
   ' Data Binding Properties - auto-generated from Property Binding Table - do not modify this. 

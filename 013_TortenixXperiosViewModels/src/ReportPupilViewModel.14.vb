@@ -2,7 +2,6 @@ Imports System.Threading
 Imports Tortenix.Xperios.Core
 
 Partial Public Class ReportPupilViewModel
-    Inherits ListModifyItemBaseViewModel
 
     '''<summary>Label for [From Date]</summary>
     Public ReadOnly Property ReportPeriod_FromDate_Label As String

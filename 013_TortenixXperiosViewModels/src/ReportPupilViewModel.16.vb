@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Models
 Imports System.Threading
 
 Partial Public Class ReportPupilViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "View Model Fields"
 

@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.Models
 Imports System.ComponentModel
 
 Partial Public Class ReportPupilViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' Visibility of the DBS check value follows the same rule as every field here: the user

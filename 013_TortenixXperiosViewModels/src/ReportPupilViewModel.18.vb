@@ -8,7 +8,6 @@ Imports Tortenix.Xperios.Parentivity.Core
 Imports VelneNor.SDK.Models
 
 Partial Public Class ReportPupilViewModel
-    Inherits Tortenix.Xperios.ViewModels.ListModifyItemBaseViewModel
 
 #Region "Report Fields"
 

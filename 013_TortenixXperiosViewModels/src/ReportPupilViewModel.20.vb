@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Models
 Imports VelneNor.SDK
 
 Partial Public Class ReportPupilViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "Item 0 - Computed Vars"
 

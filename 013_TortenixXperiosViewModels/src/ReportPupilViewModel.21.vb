@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public Class ReportPupilViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "Fields"
 

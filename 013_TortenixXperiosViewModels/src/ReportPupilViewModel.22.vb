@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ReportPupilViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "LKTuitionApplicant Columns"
 

@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Core
 
 Partial Public Class ReportPupilViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' The property names below double as the keys for user overrides of label, format and

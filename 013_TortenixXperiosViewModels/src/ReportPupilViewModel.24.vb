@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public Class ReportPupilViewModel
-    Inherits ListModifyItemBaseViewModel
 
     Public ReadOnly Property TuitionApplicant_PupilDuration_Visible As Boolean
         Get

@@ -8,7 +8,6 @@ Imports Tortenix.Xperios.Models
 #End Region
 
 Partial Public Class ReportPupilViewModel
-    Inherits ListModifyItemBaseViewModel
 
 
 #Region "Base"

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy.BulkUpdates
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ReportPupilViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' Finishes only after the event delegate lookup load has been awaited.

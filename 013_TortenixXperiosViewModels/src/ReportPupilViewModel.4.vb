@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public Class ReportPupilViewModel
-    Inherits ListModifyItemBaseViewModel
 #Region " Pupil LK Records "
     ''' <summary>
     ''' Every field in this class follows one pattern: a value read from a lookup record, a label

@@ -7,7 +7,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class ReportPupilViewModel
-  Inherits ListModifyItemBaseViewModel
 
 #Region " Properties "
 #Region " ReportAuthorisedBy Properties "

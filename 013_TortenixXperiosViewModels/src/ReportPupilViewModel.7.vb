@@ -6,7 +6,6 @@ Imports VelneNor.SDK
 Imports Tortenix.Xperios.Core.DAO
 
 Partial Public Class ReportPupilViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "VMProperties"
 

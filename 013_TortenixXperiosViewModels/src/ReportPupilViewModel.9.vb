@@ -9,7 +9,6 @@ Imports Tortenix.Xperios.Core.ParameterHelper.ParameterType
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ReportPupilViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "Table columns exposed as Propertys"
 

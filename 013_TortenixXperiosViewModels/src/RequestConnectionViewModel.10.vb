@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class RequestConnectionViewModel
-  Inherits Tortenix.Xperios.ViewModels.ListModifyItemBaseViewModel
 
 #Region "Pupil Been In Care"
 

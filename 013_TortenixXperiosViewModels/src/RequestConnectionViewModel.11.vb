@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Models
 Imports System.Threading
 
 Partial Public Class RequestConnectionViewModel
-	Inherits ListModifyItemBaseViewModel
 
 	'Muppet Generated Code:Begin
 	#Region "Muppet Field Aliases"

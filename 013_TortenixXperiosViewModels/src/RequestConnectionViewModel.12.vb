@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public Class RequestConnectionViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' Each field in this class follows one pattern: a read-only value from a lookup, an optional

@@ -14,7 +14,6 @@ Imports Tortenix.Xperios.Core.TortenixCoreEnums
 Imports Tortenix.Xperios.Models.TypeConverters
 
 Partial Public Class RequestConnectionViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "Shared Models"
 

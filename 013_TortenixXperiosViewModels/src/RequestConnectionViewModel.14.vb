@@ -2,7 +2,6 @@ Imports System.ComponentModel.DataAnnotations
 Imports Tortenix.Xperios.Core
 Imports simpleCore.User
 Partial Public Class RequestConnectionViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "Reference Properties"
 

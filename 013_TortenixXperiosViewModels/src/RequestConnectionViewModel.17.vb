@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public Class RequestConnectionViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' Property Label for TeacherID_EWCRegistrationCategory

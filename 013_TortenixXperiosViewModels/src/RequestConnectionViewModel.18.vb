@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Models
 Imports System.ComponentModel
 
 Partial Public Class RequestConnectionViewModel
-    Inherits ListModifyItemBaseViewModel
 
 
     ''' <summary>

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Core.PublicEnums
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class RequestConnectionViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "Commands & Public Routines"
 

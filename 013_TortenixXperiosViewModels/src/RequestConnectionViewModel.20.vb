@@ -10,7 +10,6 @@ Imports Tortenix.Xperios
 #End Region
 
 Partial Public Class RequestConnectionViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "Loading"
 

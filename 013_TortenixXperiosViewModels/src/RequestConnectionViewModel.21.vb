@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.Client.RestClient.DTO
 Imports Tortenix.Xperios.Client.APIRequests
 
 Partial Public Class RequestConnectionViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "LK ensuring helper methods"
 

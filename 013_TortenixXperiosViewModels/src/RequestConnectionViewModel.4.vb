@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Core
 Imports System.Data
 
 Partial Public Class RequestConnectionViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' Builds one request connection item. The parent collection, the model and an optional lookup

@@ -24,7 +24,6 @@ Imports Tortenix.Xperios.ViewModels.MainFormBaseViewModel
 Imports Tortenix.Xperios.ViewModels.OpenFileResultViewModel
 
 Partial Public Class RequestConnectionViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "Plan - LKActivityPlan"
 

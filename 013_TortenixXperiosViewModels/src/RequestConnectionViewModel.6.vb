@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.ViewModels.CoreDataModels.CommunicationManager.Connecti
 Imports UMD
 
 Partial Public Class RequestConnectionViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "Variables"
 

@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Client
 Imports Tortenix.Xperios.Core
 
 Partial Public Class RequestConnectionViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "Properies"
 

@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.DataProxy
 Imports System.ComponentModel
 Partial Public Class ResourceGroupViewModel
-    Inherits RecordCardBaseViewModel(Of ResourceGroupModel)
 
 #Region "Activity Rate Properties"
 

@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 
 
 Partial Public Class ResourceGroupViewModel
-    Inherits RecordCardBaseViewModel(Of Models.ResourceGroupModel)
 
 #Region "ResourceGroup_Props"
 

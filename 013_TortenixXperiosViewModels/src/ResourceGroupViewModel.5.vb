@@ -7,7 +7,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 #End Region
 Partial Public Class ResourceGroupViewModel
-	Inherits RecordCardBaseViewModel(Of ResourceGroupModel)
 
 
 #Region "Public Destructors"

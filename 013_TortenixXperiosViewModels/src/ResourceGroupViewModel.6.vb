@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.ViewModels.Interfaces
 
 Partial Public Class ResourceGroupViewModel
-    Inherits RecordCardBaseViewModel(Of ResourceGroupModel)
 
     ''' <summary>
     ''' Returns the reply of the last step that ran. If BeforeUpdateProcessUserCodeAsync fails,

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ResourceGroupViewModel
-    Inherits RecordCardBaseViewModel(Of ResourceGroupModel)
 
 #Region "Load lookups"
 #End Region

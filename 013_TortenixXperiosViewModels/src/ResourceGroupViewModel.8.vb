@@ -5,7 +5,6 @@ Imports System.Collections.Immutable
 Imports System.Xml.Serialization
 
 Partial Public Class ResourceGroupViewModel
-    Inherits RecordCardBaseViewModel(Of Models.ResourceGroupModel)
 
     ''' <summary>
     ''' Handles the resource type commands of this card and passes every other command to the base

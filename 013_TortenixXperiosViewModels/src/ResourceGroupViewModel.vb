@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Models
 
 
 Partial Public Class ResourceGroupViewModel
-    Inherits RecordCardBaseViewModel(Of Models.ResourceGroupModel)
 
     ''' <summary>
     ''' The child resource types of this group. DefineDependantViewModels fills this in, and the

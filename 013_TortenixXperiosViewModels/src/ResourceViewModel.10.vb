@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ResourceViewModel
-  Inherits RecordCardBaseViewModel(Of ResourceModel)
   Implements IActivityServiceViewModel
 
 #Region "Record Card Fields"

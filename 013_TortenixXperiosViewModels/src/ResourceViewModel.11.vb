@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Models
 Imports SkiaSharp
 
 Partial Public Class ResourceViewModel
-    Inherits RecordCardBaseViewModel(Of ResourceModel)
     Implements IActivityServiceViewModel
 
 #Region "Userfields"

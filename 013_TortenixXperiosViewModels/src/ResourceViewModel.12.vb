@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ResourceViewModel
-    Inherits RecordCardBaseViewModel(Of Models.ResourceModel)
     Implements IActivityServiceViewModel
 
 #Region "Base object Overrides"

@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.Models
 Imports SkiaSharp
 
 Partial Public Class ResourceViewModel
-    Inherits RecordCardBaseViewModel(Of ResourceModel)
     Implements IActivityServiceViewModel
 
     Public Overrides Async Function ProcessCommandAsync(Param As Object) As Task(Of CommandReplyContext)

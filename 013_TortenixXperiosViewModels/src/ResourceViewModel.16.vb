@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Models
 
 Partial Public Class ResourceViewModel
 
-    Inherits RecordCardBaseViewModel(Of ResourceModel)
     Implements IActivityServiceViewModel
 
 #Region " Save Record Methods "

@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.TortenixCoreEnums
 Imports Tortenix.Xperios.TortenixViewEnums
 
 Partial Public Class ResourceViewModel
-    Inherits RecordCardBaseViewModel(Of ResourceModel)
     Implements IActivityServiceViewModel
 
     ''' <summary>

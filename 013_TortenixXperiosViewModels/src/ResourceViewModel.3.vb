@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.Models
 
 
 Partial Public Class ResourceViewModel
-    Inherits RecordCardBaseViewModel(Of ResourceModel)
 
 #Region "#### Properties ####"
 

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ResourceViewModel
-    Inherits RecordCardBaseViewModel(Of Global.Tortenix.Xperios.Models.ResourceModel)
     Implements IActivityServiceViewModel
 
 #Region "ActivityRateChargeBasis"

@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Client
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class ResourceViewModel
-    Inherits RecordCardBaseViewModel(Of ResourceModel)
     Implements IActivityServiceViewModel
 
 #Region "VSEditor (tblActivityRate)"

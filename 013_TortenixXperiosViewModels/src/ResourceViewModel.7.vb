@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ResourceViewModel
-    Inherits RecordCardBaseViewModel(Of ResourceModel)
     Implements IActivityServiceViewModel
 
     ''' <summary>

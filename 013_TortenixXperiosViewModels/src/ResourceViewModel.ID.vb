@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.DataProxy
 Partial Public Class ResourceViewModel
-	Inherits RecordCardBaseViewModel(Of ResourceModel)
 	Implements IActivityServiceViewModel
 	Public Overloads Overrides Async Function GetItemAsync(ID As Guid, Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
 		Me.ID = ID

@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class SLARequestChangeViewModel
-  Inherits ListModifyItemBaseViewModel
 
 #Region "ViewModelBase"
 

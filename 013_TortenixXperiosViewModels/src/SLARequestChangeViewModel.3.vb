@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class SLARequestChangeViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "ActivityPlan Selectable Columns"
     ' ActivityPlan.StartDate

@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class SLARequestChangeViewModel
-	Inherits ListModifyItemBaseViewModel
 
 	''' <summary>
 	''' This partial class adds one group of read-only members per shown field. Each group has a

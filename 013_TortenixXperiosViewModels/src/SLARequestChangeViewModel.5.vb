@@ -4,7 +4,6 @@ Option Explicit On
 Imports Tortenix.Xperios.Core
 
 Partial Public Class SLARequestChangeViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' The label and visibility properties in this class all follow one pattern: a per-user

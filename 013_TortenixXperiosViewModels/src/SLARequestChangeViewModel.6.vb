@@ -1,6 +1,5 @@
 Imports Tortenix.Xperios.Core
 Partial Public Class SLARequestChangeViewModel
-    Inherits Tortenix.Xperios.Core.ListModifyItemBaseViewModel
 
 #Region "Properties"
 #Region "Field: SLARequestID.Latitude"

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class SLARequestChangeViewModel
-    Inherits ListModifyItemBaseViewModel
 
 
 #Region "SchoolID_BillingMethod"

@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.Models
 ''' ViewModel for a SLA Request change
 ''' </summary>
 Partial Public Class SLARequestChangeViewModel
-    Inherits ListModifyItemBaseViewModel
 #Region " User controlled properties (including custom fields) "
 
     Public ReadOnly Property SchoolID_FundingDsc_Label As String

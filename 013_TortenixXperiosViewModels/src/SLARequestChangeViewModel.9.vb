@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 Partial Public Class SLARequestChangeViewModel
-    Inherits Tortenix.Xperios.ViewModels.ListModifyItemBaseViewModel
 
     Public Overrides Async Function SaveDataAsync() As Task(Of ServerReplyContext)
         Dim Response As ServerReplyContext = Await Me.BeforeUpdateUserCodeAsync()

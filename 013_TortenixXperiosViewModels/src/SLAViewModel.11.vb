@@ -8,12 +8,12 @@ Imports Tortenix.Xperios.Client
 Imports System.Threading.Tasks
 
 Partial Public Class SLAViewModel
-    Inherits ListModifyItemBaseViewModel
 
     Public Enum VMSLAListLookupEnum
 
         AcademicYearTerm
 
+        AcademicYearTermLK = AcademicYearTerm
     End Enum
 
     ''' <summary>

@@ -8,7 +8,6 @@ Imports VelneNor.Interfaces
 
 
 Partial Public Class SLAViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region " SQL Framework for TABLE: SLA "
 

@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class SLAViewModel
-    Inherits ListModifyItemBaseViewModel
 
 
     ''' <summary>

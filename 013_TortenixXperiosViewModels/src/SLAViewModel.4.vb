@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class SLAViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' Part of the view model that exposes fields of the contact reached through

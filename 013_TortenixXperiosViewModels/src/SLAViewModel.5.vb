@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Core.TortenixCoreEnums
 
 Partial Public Class SLAViewModel
-    Inherits ListModifyItemBaseViewModel
 
 
     ''' <summary>

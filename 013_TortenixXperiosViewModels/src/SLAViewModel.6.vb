@@ -2,7 +2,6 @@ Imports System.ComponentModel
 Imports Tortenix.Xperios.Core
 
 Partial Public Class SLAViewModel
-    Inherits Tortenix.Xperios.ViewModels.ListModifyItemBaseViewModel
 
 #Region "Properties for SignedBy_ContactLK"
 

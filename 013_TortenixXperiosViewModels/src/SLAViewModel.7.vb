@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Core.XperiosTypes
 
 Partial Public Class SLAViewModel
-    Inherits Tortenix.Xperios.Core.ListModifyItemBaseViewModel
 
 #Region "Properties"
 

@@ -4,7 +4,6 @@ Imports System.Diagnostics
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class SLAViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ReadOnly Property ShowSLATuition As Boolean
 

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class SLAViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region " Save Database Calls "
 
@@ -87,9 +86,6 @@ Partial Public Class SLAViewModel
         Return (True)
     End Function
 
-    Public Enum VMSLAListLookupEnum
-        AcademicYearTermLK
-    End Enum
 
     Public Async Function LoadListLookupsAsync(ListLookup As VMSLAListLookupEnum) As Task
         Select Case ListLookup

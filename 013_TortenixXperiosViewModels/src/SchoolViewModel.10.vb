@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Core
 
 
 Partial Public Class SchoolViewModel
-    Inherits RecordCardBaseViewModel(Of Models.SchoolModel)
     Implements IContactTypeViewModel
     Implements IActivityClientViewModel
 

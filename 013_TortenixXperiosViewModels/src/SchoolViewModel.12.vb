@@ -9,7 +9,6 @@ Imports Tortenix.Xperios.Core.Interfaces
 Imports Tortenix.Xperios.Client
 
 Partial Public Class SchoolViewModel
-	Inherits RecordCardBaseViewModel(Of SchoolModel)
 
 ' SchoolViewModel.vb
 #Region "Update Code - After Update Code"

@@ -7,7 +7,6 @@ Imports Tortenix.Xperios.Models.XperiosEnums
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class SchoolViewModel
-    Inherits RecordCardBaseViewModel(Of SchoolModel)
     Implements IContactTypeViewModel, IActivityClientViewModel
 
 #Region "Processcommand"

@@ -12,7 +12,6 @@ Imports System.Collections.ObjectModel
 ''' SchoolViewModel
 ''' </summary>
 Partial Public Class SchoolViewModel
-    Inherits RecordCardBaseViewModel(Of SchoolModel)
     Implements IContactTypeViewModel, IActivityClientViewModel
 #Region "Properties"
     Public Property ContactViewModel As ContactViewModel

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Models.CoreModels
 
 Partial Public Class SchoolViewModel
-    Inherits RecordCardBaseViewModel(Of SchoolModel)
     Implements IContactTypeViewModel, IActivityClientViewModel
 
     ''' <summary>

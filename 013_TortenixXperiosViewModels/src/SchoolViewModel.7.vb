@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.DataProxy
 ''' ViewModel for the School Model
 ''' </summary>
 Partial Public Class SchoolViewModel
-    Inherits RecordCardBaseViewModel(Of SchoolModel)
     Implements IContactTypeViewModel
 
     Implements IActivityClientViewModel

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Core
 
 Partial Public Class SchoolViewModel
-    Inherits RecordCardBaseViewModel(Of SchoolModel)
     Implements IContactTypeViewModel
     Implements IActivityClientViewModel
 

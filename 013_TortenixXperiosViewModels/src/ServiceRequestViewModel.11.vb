@@ -7,7 +7,6 @@ Imports VelneNor.SDK
 Imports Microsoft.VisualBasic.CompilerServices
 
 Partial Public Class ServiceRequestViewModel
-    Inherits Tortenix.Xperios.ViewModels.ListModifyItemBaseViewModel
 
 #Region " Columns "
 

@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports VelneNor
 
 Partial Public Class ServiceRequestViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "View Fields"
 

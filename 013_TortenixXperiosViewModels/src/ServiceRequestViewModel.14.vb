@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Client
 Imports Tortenix.Xperios.Core
 Partial Public Class ServiceRequestViewModel
-    Inherits ListModifyItemBaseViewModel
 
     Public ReadOnly Property ServiceType_MultiActivityDiscountType_Formatted() As String
         Get

@@ -8,7 +8,6 @@ Imports System.ComponentModel.DataAnnotations
 Imports System.Threading
 
 Partial Public Class ServiceRequestViewModel
-    Inherits ListModifyItemBaseViewModel
 
 
     Public ReadOnly Property ServiceType_Requires2ndContact_Label As String

@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Models
 Imports SkiaSharp
 
 Partial Public Class ServiceRequestViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' Pushes this item's pending change to the sync store. An item that was neither added,

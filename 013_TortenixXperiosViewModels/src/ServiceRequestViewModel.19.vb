@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class ServiceRequestViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' Each loader only awaits its Ensure method, so any exception from that load reaches the

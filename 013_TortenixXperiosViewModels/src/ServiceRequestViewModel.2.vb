@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ServiceRequestViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region " Accessors "
 #Region " Notes "

@@ -7,7 +7,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ServiceRequestViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "Properties"
 
@@ -758,8 +757,6 @@ Partial Public Class ServiceRequestViewModel
 
 #Region "LK Array Support"
 
-    ' LKs should use the parent view model list to avoid mutliple copies
-    Private m_AcademicYearLK As List(Of LKAcademicYearViewModel)    ' this holds the LK list
     ''' <summary>
     ''' Rows in a collection share the collection's list instead of each keeping a copy. The
     ''' private field is returned only when there is no parent collection, so a list set while
@@ -794,7 +791,6 @@ Partial Public Class ServiceRequestViewModel
         End Get
     End Property
 
-    Private m_ActivityRateLK As List(Of LKActivityRateViewModel)    ' this holds the LK list
     ''' <summary>
     ''' Shared from the parent collection like AcademicYearLK; the private field is used only
     ''' without a collection.
@@ -825,7 +821,6 @@ Partial Public Class ServiceRequestViewModel
         End Get
     End Property
 
-    Private m_ProspectusItemLK As List(Of LKProspectusItemViewModel)    ' this holds the LK list
     ''' <summary>
     ''' Shared from the parent collection like AcademicYearLK; the private field is used only
     ''' without a collection.
@@ -856,7 +851,6 @@ Partial Public Class ServiceRequestViewModel
         End Get
     End Property
 
-    Private m_ResourceGroupLK As List(Of LKResourceGroupViewModel)    ' this holds the LK list
     ''' <summary>
     ''' Shared from the parent collection like AcademicYearLK; the private field is used only
     ''' without a collection.
@@ -887,7 +881,6 @@ Partial Public Class ServiceRequestViewModel
         End Get
     End Property
 
-    Private m_ServiceTypeLK As List(Of LKServiceTypeViewModel)    ' this holds the LK list
     ''' <summary>
     ''' Shared from the parent collection like AcademicYearLK; the private field is used only
     ''' without a collection.

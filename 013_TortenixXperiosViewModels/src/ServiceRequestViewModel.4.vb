@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports System.Threading
 
 Partial Public Class ServiceRequestViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region " View: AcademicYear  Field: DefaultSessions "
     ''' <summary>

@@ -16,7 +16,6 @@ Imports VelneNor.SDK
 Imports System
 
 Partial Public Class ServiceRequestViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region " ActivityRate_ActivityPlanType "
 

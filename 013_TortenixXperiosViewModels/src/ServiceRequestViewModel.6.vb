@@ -5,37 +5,18 @@ Imports Microsoft.SqlServer.Management.Smo.Agent
 Imports Tortenix.Xperios.Core
 
 Partial Public Class ServiceRequestViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "Edge of Care Referral Forms 27032025"
 #End Region
 
 #Region "Debt Advice ERF Forms 14012025"
 
-    ''' <summary>
-    ''' This is nullable, so an unset category (Nothing) stays distinct from 0. It is separate
-    ''' from Booker_ContactCategory, which reads from the booker lookup and is a plain Integer.
-    ''' </summary>
-    Public Property ContactCategory As Integer?
 
 
 #End Region
 
 #Region "Referred Service"
 
-    <VSEditor("tblActivityRate", "DiscountIfPupilInDirectSchoolTuition")>
-    Public ReadOnly Property ActivityRate_DiscountIfPupilInDirectSchoolTuition As Single
-        Get
-            ' Design mode returns a fixed non-zero sample, so the designer renders the field
-            ' with a value and, being non-zero, as visible.
-            If Bootstrapper.IsDesignMode Then
-                Return 1
-            Else
-                Return If(ActivityRate_ActivityRateLK?.DiscountIfPupilInDirectSchoolTuition, Nothing)
-            End If
-
-        End Get
-    End Property
     Public ReadOnly Property ActivityRate_DiscountIfPupilInDirectSchoolTuition_Label As String
         Get
             Dim strLabel As String = ""

@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Core
 
 Partial Public Class ServiceRequestViewModel
 
-    Inherits ListModifyItemBaseViewModel
 
 #Region " Data Members "
 

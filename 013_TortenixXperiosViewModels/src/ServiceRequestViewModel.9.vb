@@ -7,7 +7,6 @@ Imports Tortenix.Xperios.Models
 
 
 Partial Public Class ServiceRequestViewModel
-    Inherits ListModifyItemBaseViewModel
 
 
 #Region "Debtor_County"

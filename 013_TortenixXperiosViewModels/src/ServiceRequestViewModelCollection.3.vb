@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ServiceRequestViewModelCollection
-    Inherits ListBaseViewModelCollection(Of ServiceRequestViewModel)
 
     ''' <summary>
     ''' Loads the lookup entries for one booker. With ClearList False, existing entries stay and

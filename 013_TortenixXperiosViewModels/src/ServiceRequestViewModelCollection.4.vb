@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ServiceRequestViewModelCollection
-  Inherits ListBaseViewModelCollection(Of ServiceRequestViewModel)
 
 #Region "Get Lists for Lookup"
 

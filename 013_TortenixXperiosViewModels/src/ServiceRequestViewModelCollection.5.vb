@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ServiceRequestViewModelCollection
-    Inherits ListBaseViewModelCollection(Of ServiceRequestViewModel)
 
     ''' <summary>
     ''' By default ClearList is False, so results are loaded without clearing the list first.

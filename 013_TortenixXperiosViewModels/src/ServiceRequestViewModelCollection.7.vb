@@ -1,5 +1,4 @@
 Partial Public Class ServiceRequestViewModelCollection
-    Inherits ListBaseViewModelCollection(Of ServiceRequestViewModel)
 
     Public Async Function LoadDependantListAsync(ItemList As List(Of Models.ServiceRequestModel)) As Task
         Dim VM As ServiceRequestViewModel

@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Models
 
 
 Partial Public Class ServiceRequestViewModelCollection
-    Inherits ListBaseViewModelCollection(Of ServiceRequestViewModel)
 
 
     Public Async Function UpdateListAsync(Optional ObjectStateAction As Core.DataEnums.ObjectStateActionEnum = Core.DataEnums.ObjectStateActionEnum.All) As Task(Of Core.ServerReplyContext)

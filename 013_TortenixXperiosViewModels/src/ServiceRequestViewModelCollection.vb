@@ -7,7 +7,6 @@ Imports Tortenix.Xperios.Models
 
 
 Partial Public Class ServiceRequestViewModelCollection
-    Inherits ListBaseViewModelCollection(Of Tortenix.Xperios.ViewModels.ServiceRequestViewModel)
 
     ' Main Constructor
     Sub New(RootViewModel As IUpdateableViewModel, ParentViewModel As IUpdateableViewModel, Optional IsDependancyViewModel As Boolean = True)

@@ -2,7 +2,6 @@ Imports System.ComponentModel
 Imports Tortenix.Xperios.Core
 
 Partial Public Class ServiceTypeViewModel
-    Inherits RecordCardBaseViewModel(Of Models.ServiceTypeModel)
 
 #Region "Properties"
 

@@ -12,7 +12,6 @@ Imports Tortenix.Xperios.Core.XperiosModelBase
 
 Partial Public Class ServiceTypeViewModel
 
-    Inherits RecordCardBaseViewModel(Of ServiceTypeModel)
 
 
 #Region "Resource Properties"

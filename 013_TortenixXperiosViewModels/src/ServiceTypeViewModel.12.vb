@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ServiceTypeViewModel
-    Inherits Core.RecordCardBaseViewModel(Of Tortenix.Xperios.Models.ServiceTypeModel)
 
 
 #Region "Resource ServiceType_SendNewApplicationEmail"

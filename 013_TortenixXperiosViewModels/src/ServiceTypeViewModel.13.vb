@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public Class ServiceTypeViewModel
-    Inherits RecordCardBaseViewModel(Of Models.ServiceTypeModel)
 
     ''' <summary>
     ''' Each field has the same three parts: the value read through its lookup object, a _Label

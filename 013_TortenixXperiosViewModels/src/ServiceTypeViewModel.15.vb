@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ServiceTypeViewModel
-    Inherits RecordCardBaseViewModel(Of ServiceTypeModel)
 
 
     Public Overrides Sub PropertyModified(Of T)(PropertyName As String, OldValue As T, Optional SetModified As Boolean = True)

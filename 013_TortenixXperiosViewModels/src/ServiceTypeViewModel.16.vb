@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Models
 
 Partial Public Class ServiceTypeViewModel
 
-    Inherits RecordCardBaseViewModel(Of Tortenix.Xperios.Models.ServiceTypeModel)
 
 #Region "View Logic"
 

@@ -7,7 +7,6 @@ Imports Tortenix.Xperios.ViewModels.NonWorkingTimeViewModelCollection
 
 
 Partial Public Class ServiceTypeViewModel
-    Inherits RecordCardBaseViewModel(Of ServiceTypeModel)
 
     ''' <summary>
     ''' The mask must be set before the base call so the fetch includes the area data.

@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Core.DataEnums
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ServiceTypeViewModel
-    Inherits RecordCardBaseViewModel(Of ServiceTypeModel)
 
 #Region "Loading/Initialising Functions"
 

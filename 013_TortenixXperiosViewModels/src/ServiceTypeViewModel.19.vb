@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ServiceTypeViewModel
-    Inherits RecordCardBaseViewModel(Of ServiceTypeModel)
 
     Public Overrides Async Function GetItemAsync(Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
         ' Stored first because LoadLinkedTablesAsync reads it later.

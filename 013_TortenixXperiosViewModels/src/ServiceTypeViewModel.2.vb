@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Client
 Imports Tortenix.Xperios.Core
 
 Partial Public Class ServiceTypeViewModel
-    Inherits RecordCardBaseViewModel(Of Models.ServiceTypeModel)
 
     Public ReadOnly Property AssignmentInfo_Label As String
         Get

@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Models
 Imports System.Collections.Concurrent
 
 Partial Public Class ServiceTypeViewModel
-    Inherits RecordCardBaseViewModel(Of ServiceTypeModel)
 
 
     ''' <summary>

@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Client
 Partial Public Class ServiceTypeViewModel
-    Inherits RecordCardBaseViewModel(Of ServiceTypeModel)
 
     ''' <summary>
     ''' Each field on this card follows one pattern: a value property plus _Label, _ToolTip and

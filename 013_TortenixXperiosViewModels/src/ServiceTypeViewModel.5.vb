@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Models
 
 Partial Public Class ServiceTypeViewModel
 
-    Inherits RecordCardBaseViewModel(Of Models.ServiceTypeModel)
 
 #Region "Fields"
 

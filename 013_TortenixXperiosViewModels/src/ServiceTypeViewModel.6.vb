@@ -4,7 +4,6 @@ Imports System.ComponentModel
 Imports Tortenix.Xperios.Core
 
 Partial Public Class ServiceTypeViewModel
-    Inherits RecordCardBaseViewModel(Of ServiceTypeModel)
 
 #Region " Public Properties "
 

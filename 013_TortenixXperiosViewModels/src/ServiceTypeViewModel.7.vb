@@ -1,6 +1,5 @@
 Imports Tortenix.Xperios.Core
 Partial Public Class ServiceTypeViewModel
-    Inherits RecordCardBaseViewModel(Of Models.ServiceTypeModel)
 
     Public ReadOnly Property ServiceTypeFullDsc_ToolTip As String
         Get

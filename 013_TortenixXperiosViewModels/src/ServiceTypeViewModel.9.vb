@@ -8,7 +8,6 @@ Imports System.ComponentModel
 
 
 Partial Public Class ServiceTypeViewModel
-    Inherits RecordCardBaseViewModel(Of ServiceTypeModel)
 
     ''' <summary>
     ''' Read-only projections of the linked note-of-interest area and service type for the

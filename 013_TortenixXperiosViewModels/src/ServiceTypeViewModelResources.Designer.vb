@@ -2,7 +2,6 @@ Option Strict On
 Option Explicit On
 
 Partial Public Class ServiceTypeViewModel
-    Inherits RecordCardBaseViewModel(Of Tortenix.Xperios.Models.ServiceTypeModel)
 
     <Tortenix.Xperios.Core.VSEditor("tblServiceType", "SendServiceRequestAndChangeEmail")>
     Public Property SendServiceRequestAndChangeEmail As Boolean

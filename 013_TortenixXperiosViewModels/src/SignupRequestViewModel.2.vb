@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Core
 
 
 Partial Public Class SignupRequestViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' Decides whether the last name field is shown. A user-code answer wins. With none, the field

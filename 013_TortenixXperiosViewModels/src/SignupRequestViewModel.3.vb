@@ -10,7 +10,6 @@ Imports System.Resources
 #End Region
 
 Partial Public Class SignupRequestViewModel
-    Inherits ViewModels.ListModifyItemBaseViewModel
 
 
 #Region "Fields Visibility"

@@ -1,7 +1,6 @@
 Imports System.ComponentModel
 Imports Tortenix.Xperios.Core
 Partial Public Class SignupRequestViewModel
-    Inherits ListModifyItemBaseViewModel
 #Region "Navigational Properties Copied from LKContact"
 
     ''' <summary>

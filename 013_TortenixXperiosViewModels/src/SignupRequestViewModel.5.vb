@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class SignupRequestViewModel
-  Inherits ListModifyItemBaseViewModel
 
 
 #Region "Customer ID Fields"

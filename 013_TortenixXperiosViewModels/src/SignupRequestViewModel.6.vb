@@ -9,7 +9,6 @@ Imports Tortenix.Xperios.Models
 
 Partial Public Class SignupRequestViewModel
 
-	Inherits ListModifyItemBaseViewModel
 
 #Region "Explicit Property for CustomerID - PaymentProviderAPIPassword"
 

@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Models
 
 
 Partial Public Class SignupRequestViewModel
-    Inherits ListModifyItemBaseViewModel
 
     Protected Friend Async Function GetLinkedTablesAsync() As Task(Of ServerReplyContext)
         Return Await Task.FromResult(New ServerReplyContext)

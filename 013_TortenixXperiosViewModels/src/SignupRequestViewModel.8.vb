@@ -5,7 +5,6 @@ Option Infer On
 Imports Tortenix.Xperios.Models
 
 Partial Public Class SignupRequestViewModel
-    Inherits ListModifyItemBaseViewModel
 #Region "Looktables" 'Ensure Looktables
 
     ''' <summary>

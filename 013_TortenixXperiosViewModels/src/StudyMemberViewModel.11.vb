@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class StudyMemberViewModel
-	Inherits PupilActivityViewModel
 	Implements ITaskPanelViewModel
 
 #Region "Properties for PupilID_DoctorsAddress"

@@ -10,7 +10,6 @@ Imports Tortenix.XperiosUICore.Tabs
 Imports System.Collections.Immutable
 
 Partial Public Class StudyMemberViewModel
-    Inherits PupilActivityViewModel
     Implements ITaskPanelViewModel
 
 #Region "Visiblity"
@@ -107,22 +106,6 @@ Partial Public Class StudyMemberViewModel
 #Region "Expanders"
 
     Private m_StudyItems_IsExpanded As Boolean
-    Public Property StudyItems_IsExpanded As Boolean
-        Get
-            Return m_StudyItems_IsExpanded
-        End Get
-        Set(value As Boolean)
-            If ChangePropertyValue(m_StudyItems_IsExpanded, value) Then
-                RaisePropertyChanged("StudyItems_IsExpanded")
-                ' Only a change to True starts a load. It runs on a thread-pool task that is not
-                ' awaited, so the setter returns before loading ends. Collapsing never clears
-                ' loaded data.
-                If value = True Then
-                    Task.Run(AddressOf get_StudyItems)
-                End If
-            End If
-        End Set
-    End Property
 
     Private m_WebLinkDetails_IsExpanded As Boolean
     Public Property WebLinkDetails_IsExpanded As Boolean

@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Models
 
 
 Partial Public Class StudyMemberViewModel
-	Inherits PupilActivityViewModel
 	Implements ITaskPanelViewModel
 
 	Public Async Function GetStudyMemberItemViewModelsAsync(Optional forceReReadOfItems As Boolean = False) As Task(Of ServerReplyContext)
@@ -35,16 +34,6 @@ Partial Public Class StudyMemberViewModel
 		Return New ServerReplyContext
 	End Function
 
-	Public Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
-		Dim serverReply As ServerReplyContext
-		If Me.ItemModel Is Nothing Then
-			serverReply = Await GetItemAsync(0)
-		Else
-			serverReply = New ServerReplyContext
-		End If
-
-		Return serverReply
-	End Function
 
 	Public Async Function SaveAsync() As Task(Of ServerReplyContext) Implements ITaskPanelViewModel.SaveAsync
 		Return Await SaveStudyMemberAsync()
@@ -85,9 +74,6 @@ Partial Public Class StudyMemberViewModel
 		Return Await Task.FromResult(New ServerObjectReplyContext(Of CalculationOutput))
 	End Function
 
-	Public Async Function GetItemAsync(dependantsMask As Integer) As Task(Of ServerReplyContext)
-		Return Await GetItemAsync(Me.StudyMember, dependantsMask)
-	End Function
 
 	Public Async Function GetItemAsync(studyMemberId As Integer, dependantsMask As Integer) As Task(Of ServerReplyContext)
 		Me.IncludeDependantsMask = dependantsMask
@@ -123,8 +109,5 @@ Partial Public Class StudyMemberViewModel
 		Return serverReply.ToServerReplyContext()
 	End Function
 
-	Public Async Function LoadLinkedTablesAsync() As Task(Of ServerReplyContext)
-		Return Await Task.FromResult(New ServerReplyContext)
-	End Function
 
 End Class

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Models
 Imports VelneNor.SDK
 
 Partial Public Class StudyMemberViewModel
-    Inherits PupilActivityViewModel
     Implements ITaskPanelViewModel
 
 

@@ -6,7 +6,6 @@ Imports System.Threading
 Imports Zendevio.Models
 
 Partial Public Class StudyMemberViewModel
-	Inherits PupilActivityViewModel
 	Implements ITaskPanelViewModel
 	#Region "PreviousStudyMember_LeaveRequestDate"
 	

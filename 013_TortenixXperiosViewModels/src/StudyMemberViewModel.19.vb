@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class StudyMemberViewModel
-    Inherits PupilActivityViewModel
     Implements ITaskPanelViewModel
 
 #Region "Properties"
@@ -676,64 +675,9 @@ Partial Public Class StudyMemberViewModel
         End Get
     End Property
 
-    Public ReadOnly Property VATCode_Archive_Label As String
-        Get
-            Dim labelDsc As String = ""
-            If Not UserGetLabelDsc("VATCode_Archive", labelDsc) Then
-                labelDsc = XperiosLanguage.GetLanguageString("Archive", "Archive")
-            End If
-            Return labelDsc
-        End Get
-    End Property
 
-    ''' <summary>
-    ''' The archive flag is shown by default even when no VAT code item resolves and it reads
-    ''' False.
-    ''' </summary>
-    Public ReadOnly Property VATCode_Archive_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("VATCode_Archive")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.UseDefault
-                    Return True
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
-    ''' <summary>
-    ''' The change event is raised only when ChangePropertyValue reports that the stored
-    ''' reference was replaced.
-    ''' </summary>
-    Public Property WebLinkViewModelCollection As WebLinkViewModelCollection
-        Get
-            Return m_WebLinkViewModelCollection
-        End Get
-        Set(value As WebLinkViewModelCollection)
-            If ChangePropertyValue(Of WebLinkViewModelCollection)(m_WebLinkViewModelCollection, value, "") Then
-                RaisePropertyChanged("WebLinkViewModelCollection")
-            End If
-        End Set
-    End Property
 
-    ''' <summary>
-    ''' This has the same rule as WebLinkViewModelCollection: assigning the same instance raises
-    ''' no event.
-    ''' </summary>
-    Public Property StudyMemberItemViewModelCollection As StudyMemberItemViewModelCollection
-        Get
-            Return m_StudyMemberItemViewModelCollection
-        End Get
-        Set(value As StudyMemberItemViewModelCollection)
-            If ChangePropertyValue(Of StudyMemberItemViewModelCollection)(m_StudyMemberItemViewModelCollection, value, "") Then
-                RaisePropertyChanged("StudyMemberItemViewModelCollection")
-            End If
-        End Set
-    End Property
 
     ''' <summary>
     ''' Gets or Set if Study Items is Expanded
@@ -755,43 +699,9 @@ Partial Public Class StudyMemberViewModel
             End If
         End Set
     End Property
-    Private m_StudyItems_IsExpanded As Boolean = False
 
-    ''' <summary>
-    ''' Gets or Set if Web Link Details is Expanded
-    ''' </summary>
-    Public Property WebLinkDetails_IsExpanded As Boolean
-        Get
-            Return m_WebLinkDetails_IsExpanded
-        End Get
-        Set(value As Boolean)
-            ' The notification and the expand branch run only when the value actually changes.
-            If ChangePropertyValue(Of Boolean)(m_WebLinkDetails_IsExpanded, value, "") Then
-                RaisePropertyChanged("WebLinkDetails_IsExpanded")
-                If value Then
-                    Task.Run(Async Function()
 
-                             End Function)
-                End If
-            End If
-        End Set
-    End Property
-    Private m_WebLinkDetails_IsExpanded As Boolean = False
 
-    Private m_ChangeRequests_IsExpanded As Boolean = False
-
-    Public Property ChangeRequests_IsExpanded As Boolean
-        Get
-            Return m_ChangeRequests_IsExpanded
-        End Get
-        Set(value As Boolean)
-            ' The change is raised only when the stored value differs. This panel has no
-            ' expand-time step.
-            If ChangePropertyValue(Of Boolean)(m_ChangeRequests_IsExpanded, value, "") Then
-                RaisePropertyChanged("ChangeRequests_IsExpanded")
-            End If
-        End Set
-    End Property
 
     ''' <summary>
     ''' This is worked out on every read from InvoiceTransID, so fee detail shows only once an

@@ -4,8 +4,7 @@ Imports Tortenix.Core.ViewModels
 Imports Tortenix.Core
 Imports Tortenix.Xperios.DataProxy
 
-Public Class StudyMemberViewModel
-    Inherits PupilActivityViewModel
+Public Partial Class StudyMemberViewModel
     Implements ITaskPanelViewModel
 
     Private Shared gTaskPanelDefinition As TaskPanelDefinition
@@ -23,10 +22,6 @@ Public Class StudyMemberViewModel
 
 #Region " Construction and Destruction "
 
-    Public Sub New()
-        MyBase.New()
-
-    End Sub
 
 
 #End Region
@@ -65,16 +60,6 @@ Public Class StudyMemberViewModel
 
     End Function
 
-    Public Overrides ReadOnly Property PupilID_DisplayName As String
-        Get
-            Return PupilID_PupilLK?.DisplayName
-        End Get
-    End Property
-    Public Overrides ReadOnly Property PupilID_PupilLK As LKPupilViewModel
-        Get
-            Return Me.m_PupilID_PupilLK
-        End Get
-    End Property
 
 
     Private m_PreviousStudyMember_StudyMemberLK As LKStudyMemberViewModel
@@ -106,16 +91,6 @@ Public Class StudyMemberViewModel
 
     End Function
 
-    Public Overrides ReadOnly Property PreviousStudyMember_DisplayName As String
-        Get
-            Return PreviousStudyMember_StudyMemberLK?.DisplayName
-        End Get
-    End Property
-    Public Overrides ReadOnly Property PreviousStudyMember_StudyMemberLK As LKStudyMemberViewModel
-        Get
-            Return Me.m_PreviousStudyMember_StudyMemberLK
-        End Get
-    End Property
 
 #End Region
 
@@ -154,52 +129,9 @@ Public Class StudyMemberViewModel
 #Region " StudyMemberItems "
 
 
-    Public Async Function LoadStudyMemberItemsAsync(Optional refresh As Boolean = False) As Task(Of ServerReplyContext)
-        ' Because Or evaluates both sides, refresh always builds a new collection and discards the
-        ' old one. On failure the new collection stays assigned.
-        If Me.StudyMemberItemViewModelCollection Is Nothing Or refresh Then
-            Me.StudyMemberItemViewModelCollection = New StudyMemberItemViewModelCollection(Me.ParentCollection.ParentUpdateableViewModel, Me.ParentCollection.ParentContainerViewModel, Me, True)
-            Dim loadResponse = Await Me.StudyMemberItemViewModelCollection.GetItemsByStudyMemberAsync(Me.StudyMember)
-            If Not loadResponse.Success Then
-                DisplayErrorMessage("LoadAsync Strudy Items", loadResponse.ErrorContext, Nothing)
-                Return loadResponse
-            Else
-                Me.RaisePropertyChanged("StudyMemberItemViewModelCollection")
-                ' The totals are raised along with the items, so bound totals are read again after
-                ' the items load.
-                Me.RaisePropertyChanged("TotalCharge_Formatted")
-                Me.RaisePropertyChanged("TotalDiscount_Formatted")
-            End If
-            Return loadResponse
-        Else
-            ' A new reply is returned when nothing was loaded.
-            Return New ServerReplyContext
-        End If
-
-    End Function
 
 #End Region
 
-    Public Async Function LoadWebLinksAsync() As Task(Of ServerReplyContext)
-
-        ' Notice links are loaded only once, and Debtor must have a value. They are found by link
-        ' type and debtor, not by this member's ID.
-        If Me.WebLinkViewModelCollection Is Nothing Then
-            Me.WebLinkViewModelCollection = New WebLinkViewModelCollection(Me.ParentCollection.ParentUpdateableViewModel, Me.ParentCollection.ParentContainerViewModel, Me, True)
-            Dim loadResponse = Await Me.WebLinkViewModelCollection.GetItemsByWebLinkTypeWebLinkKeyAsync(100001, Me.Debtor.Value)
-            If Not loadResponse.Success Then
-                DisplayErrorMessage("LoadAsync Web Links", loadResponse.ErrorContext, Nothing)
-                Return loadResponse
-            Else
-                ' After loading, the first link becomes the current record.
-                Me.WebLinkViewModelCollection.RefreshCollectionList(DataEnums.SetCurrentRecordEnum.First)
-            End If
-            Return loadResponse
-        Else
-            Return New ServerReplyContext
-        End If
-
-    End Function
 
 #End Region
 
@@ -207,9 +139,6 @@ Public Class StudyMemberViewModel
 
 #Region " Properties "
 
-    Public Overrides Async Function SaveDataAsync() As Task(Of ServerReplyContext)
-        Return Await MyBase.SaveDataAsync
-    End Function
 
     Public Async Function SaveStudyMemberAsync() As Task
         ' Unmodified members are not sent to the server. A failed save is shown to the user and
@@ -243,20 +172,7 @@ Public Class StudyMemberViewModel
     Private m_OnHandCount As Integer
     Private m_SellDate As Date
     Private m_SellPrice As Decimal
-    Private m_WebLinkViewModelCollection As Tortenix.Xperios.ViewModels.WebLinkViewModelCollection
 
-    Public Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
-        If Me.ItemModel Is Nothing Then
-            Dim response = Await EnsureItemLoadedAsync()
-            If response.Success Then
-                Await Me.ParentCollection.LoadLookupsAsync
-
-            End If
-            Return response
-        Else
-            Return New ServerReplyContext
-        End If
-    End Function
 
 #End Region
 

@@ -8,7 +8,6 @@ Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class StudyMemberViewModel
 
-    Inherits PupilActivityViewModel
     Implements ITaskPanelViewModel
 
 

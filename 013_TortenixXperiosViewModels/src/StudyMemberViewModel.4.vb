@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Core
 
 Partial Public Class StudyMemberViewModel
-    Inherits PupilActivityViewModel
     Implements ITaskPanelViewModel
 
 

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models.API
 
 Partial Public Class StudyMemberViewModel
-    Inherits PupilActivityViewModel
     Implements ITaskPanelViewModel
 
     ''' <summary>

@@ -11,7 +11,6 @@ Imports SkiaSharp
 Imports Tortenix.XperiosDataProxyEX
 
 Partial Public Class StudyMemberViewModel
-    Inherits PupilActivityViewModel
     Implements ITaskPanelViewModel
 
 

@@ -13,7 +13,6 @@ Imports Zendevio.ViewModels
 #End Region 'Imports statements
 
 Partial Public Class StudyMemberViewModel
-    Inherits PupilActivityViewModel
     Implements ITaskPanelViewModel
 
 #Region "Custom Code"

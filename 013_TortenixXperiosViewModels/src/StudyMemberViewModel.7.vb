@@ -7,7 +7,6 @@ Imports Tortenix.Xperios.Core
 #Disable Warning IDE1006 ' Naming Styles
 Partial Public Class StudyMemberViewModel
 #Enable Warning IDE1006 ' Naming Styles
-    Inherits PupilActivityViewModel
     Implements ITaskPanelViewModel
 
 

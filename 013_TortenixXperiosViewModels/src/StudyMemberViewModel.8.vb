@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models.ModelEnums
 Imports VelneNor.SDK
 Partial Public Class StudyMemberViewModel
-    Inherits PupilActivityViewModel
     Implements ITaskPanelViewModel
 
     ''' <summary>

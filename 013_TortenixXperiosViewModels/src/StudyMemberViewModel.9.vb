@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public Class StudyMemberViewModel
-	Inherits Tortenix.Xperios.ViewModels.PupilActivityViewModel
 	Implements ITaskPanelViewModel
 
 #Region "LK View Model PupilLK"

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class StudyViewModel
-    Inherits RecordCardBaseViewModel(Of StudyModel)
     Implements IPupilActivityParentViewModel
     Implements IActivityServiceViewModel
 

@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Models
 Imports SkiaSharp
 
 Partial Public Class StudyViewModel
-    Inherits RecordCardBaseViewModel(Of StudyModel)
     Implements IPupilActivityParentViewModel, IActivityServiceViewModel
 
 #Region "Command Methods"

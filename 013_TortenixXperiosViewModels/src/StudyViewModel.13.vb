@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class StudyViewModel
-    Inherits RecordCardBaseViewModel(Of StudyModel)
     Implements IPupilActivityParentViewModel, IActivityServiceViewModel
 
 #Region "Enumerations"

@@ -1,6 +1,5 @@
 Imports Tortenix.Xperios.Core
 Partial Public Class StudyViewModel
-    Inherits RecordCardBaseViewModel(Of Models.StudyModel)
     Implements IPupilActivityParentViewModel
     Implements IActivityServiceViewModel
 

@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Models
 
 
 Partial Public Class StudyViewModel
-    Inherits RecordCardBaseViewModel(Of StudyModel)
     Implements IPupilActivityParentViewModel, IActivityServiceViewModel
 
 #Region "ServiceType fields"

@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public Class StudyViewModel
-    Inherits RecordCardBaseViewModel(Of Tortenix.Xperios.Models.StudyModel)
     Implements IPupilActivityParentViewModel, IActivityServiceViewModel
 
 

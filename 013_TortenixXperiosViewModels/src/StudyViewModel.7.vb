@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.Models
 ''' This partial class allows any additional code to be added that might not ordinarily be generated 
 ''' </summary>
 Partial Public Class StudyViewModel
-    Inherits RecordCardBaseViewModel(Of StudyModel)
     Implements IPupilActivityParentViewModel, IActivityServiceViewModel
 
 #Region "REGION: CONSTRUCTION"

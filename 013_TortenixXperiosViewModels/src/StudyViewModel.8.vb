@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Models
 Imports VelneNor
 
 Partial Public Class StudyViewModel
-    Inherits RecordCardBaseViewModel(Of StudyModel)
     Implements IPupilActivityParentViewModel
     Implements IActivityServiceViewModel
 

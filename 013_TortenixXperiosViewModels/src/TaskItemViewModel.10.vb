@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core, Tortenix.Xperios.Models
 
 Partial Public Class TaskItemViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region " School Properties And Methods "
 

@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Client
 Imports System.ComponentModel
 
 Partial Public Class TaskItemViewModel
-    Inherits ListModifyItemBaseViewModel
 
 '*********************************************************************************************************
 'AssignedToContactID_

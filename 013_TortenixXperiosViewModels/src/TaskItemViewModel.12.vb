@@ -8,7 +8,6 @@ Imports System.ComponentModel
 Imports Tortenix.Xperios.Models
 
 Partial Public Class TaskItemViewModel
-    Inherits ListModifyItemBaseViewModel
 
 
 #Region "Contact Code/Name"

@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Models
 Imports VelneNor.SDKCore.KeepAliveManager
 
 Partial Public Class TaskItemViewModel
-    Inherits ListModifyItemBaseViewModel 'This links the Viewmodel to the underlying table in the database
 
 #Region "Load and Save"
 

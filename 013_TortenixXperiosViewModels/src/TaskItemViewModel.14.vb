@@ -3,7 +3,6 @@ Imports System.Text.Json.Serialization
 Imports Tortenix.Xperios.Models
 
 Partial Public Class TaskItemViewModel
-    Inherits ListModifyItemBaseViewModel
 
 
     ''' <summary>

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Models
 
 
 Partial Public Class TaskItemViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "View Model Public Properties"
 

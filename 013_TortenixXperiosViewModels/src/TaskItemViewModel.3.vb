@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class TaskItemViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' The RaisedByContactID_ properties read the contact who raised the task through

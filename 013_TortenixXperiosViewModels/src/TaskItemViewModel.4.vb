@@ -3,7 +3,7 @@ Imports Tortenix.Xperios.Models
 Imports System.Threading
 Imports System.Web
 
-Partial Public Class TaskItemViewModel : Inherits ListModifyItemBaseViewModel
+Partial Public Class TaskItemViewModel
 
 #Region "RaisedByContactID Encapsulated Properties"
 

@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 Partial Public Class TaskItemViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "TaskaPartorRelatesToContactID_ContactCategory"
 

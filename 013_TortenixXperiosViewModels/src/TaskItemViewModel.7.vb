@@ -8,7 +8,6 @@ Imports System.Net.Http
 Imports System.Reflection.Metadata.Ecma335
 
 Partial Public Class TaskItemViewModel
-    Inherits ListModifyItemBaseViewModel
     ''' <summary>
     ''' Read-only fields for a task item, read through two contact lookups:
     ''' RelatesToContactID_ContactLK for the contact the task relates to, and

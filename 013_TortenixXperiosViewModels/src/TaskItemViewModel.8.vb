@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Models
 
 Partial Public Class TaskItemViewModel
 
-    Inherits Tortenix.Xperios.ViewModels.ListModifyItemBaseViewModel
 
 
     ''' <summary>

@@ -5,7 +5,6 @@ Imports VelneNor.SDK
 Imports Tortenix.Xperios.Client
 
 Partial Public Class TeacherPayClaimViewModelCollection
-     Inherits ListBaseViewModelCollection(Of TeacherPayClaimViewModel)
 
 #Region ""
 

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class TeacherPayClaimViewModelCollection
-    Inherits Tortenix.Xperios.Core.ListBaseViewModelCollection(Of TeacherPayClaimViewModel)
 
     Public Async Function GetLookupByPayClaimProcessedAsync(PayClaimProcessed As Date, Optional ClearList As Boolean = True) As Task(Of Tortenix.Xperios.Core.ServerReplyContext) ' Take lookup model into viewmodel.
         ' Passing False keeps earlier results, so several lookups can add into one list.

@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class TeacherPayClaimViewModelCollection
-    Inherits ListBaseViewModelCollection(Of TeacherPayClaimViewModel)
 
     ''' <summary>
     ''' ClearList defaults to False; pass True to have LoadListAsync clear the list before these

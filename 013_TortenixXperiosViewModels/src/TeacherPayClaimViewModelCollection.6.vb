@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class TeacherPayClaimViewModelCollection
-    Inherits ListBaseViewModelCollection(Of TeacherPayClaimViewModel)
 
 #Region "Variables"
 

@@ -5,7 +5,6 @@ Option Infer Off
 Imports Tortenix.Xperios.Core
 
 Partial Public Class TeacherPayClaimViewModelCollection
-  Inherits ListBaseViewModelCollection(Of TeacherPayClaimViewModel)
 
 #Region "Private Functions"
 

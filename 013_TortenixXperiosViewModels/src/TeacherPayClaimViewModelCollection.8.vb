@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class TeacherPayClaimViewModelCollection
-    Inherits ListBaseViewModelCollection(Of TeacherPayClaimViewModel)
 
 #Region "Update"
 

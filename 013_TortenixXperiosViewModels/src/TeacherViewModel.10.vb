@@ -8,7 +8,6 @@ Imports Tortenix.Xperios.Core.ViewModels.DataListViewModels.NonRecordModelViewMo
 Imports Tortenix.Xperios.Models
 
 Partial Public Class TeacherViewModel
-    Inherits RecordCardBaseViewModel(Of TeacherModel)
 
     ''' <summary>
     ''' Performs validation that we have all required information to be able to save.

@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class TeacherViewModel
-    Inherits RecordCardBaseViewModel(Of Models.TeacherModel)
     Implements IContactTypeViewModel, IActivityClientViewModel
 
 #Region " Overrides "

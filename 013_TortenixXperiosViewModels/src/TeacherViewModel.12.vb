@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class TeacherViewModel
-    Inherits RecordCardBaseViewModel(Of TeacherModel)
     Implements IContactTypeViewModel, IActivityClientViewModel
 
 #Region " Save Data "

@@ -9,7 +9,6 @@ Imports VelneNor.SDK
 Imports VelneNor.SDKCore.Definitions
 
 Partial Public Class TeacherViewModel
-    Inherits RecordCardBaseViewModel(Of TeacherModel)
     Implements IContactTypeViewModel, IActivityClientViewModel
 
 #Region "Lookups"

@@ -7,13 +7,12 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
-Partial Public Class TeacherViewModel : Inherits RecordCardBaseViewModel(Of TeacherModel)
+Partial Public Class TeacherViewModel
 
 #Region "Properties"
 
 #Region "Collection Properties"
 
-    Public Property TeacherContractViewModelCollection As TeacherContractViewModelCollection
 
 #End Region 'Collection Properties
 

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.TortenixCoreEnums
 Imports Tortenix.Xperios.Models
 
 Partial Public Class TeacherViewModel
-    Inherits RecordCardBaseViewModel(Of TeacherModel)
 
     Public ReadOnly Property DBSCheckSubmit_Visible As Boolean
         Get

@@ -7,7 +7,6 @@ Imports Tortenix.Xperios.Models
 
 
 Partial Public Class TeacherViewModel
-    Inherits RecordCardBaseViewModel(Of TeacherModel)
     Implements IContactTypeViewModel
     Implements IActivityClientViewModel
 

@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.ViewModels.Tables
 Imports System.Threading
 
 Partial Public Class TeacherViewModel
-    Inherits RecordCardBaseViewModel(Of TeacherModel)
     Implements IContactTypeViewModel
     Implements IActivityClientViewModel
 #Region "Class Methods"

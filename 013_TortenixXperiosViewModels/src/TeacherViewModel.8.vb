@@ -10,7 +10,6 @@ Imports HtmlAgilityPack
 
 
 Partial Public Class TeacherViewModel
-    Inherits RecordCardBaseViewModel(Of TeacherModel)
     Implements IContactTypeViewModel
     Implements IActivityClientViewModel
 

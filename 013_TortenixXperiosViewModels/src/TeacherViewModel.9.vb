@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Core.Utilities
 Imports Tortenix.Xperios.Models
 
 Partial Public Class TeacherViewModel
-    Inherits RecordCardBaseViewModel(Of TeacherModel)
     Implements IContactTypeViewModel
     Implements IActivityClientViewModel
 

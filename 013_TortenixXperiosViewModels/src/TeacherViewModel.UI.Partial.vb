@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Models
 Imports VelneNor.SDKCore
 
 Partial Public Class TeacherViewModel
-	Inherits RecordCardBaseViewModel(Of Models.TeacherModel)
 	Implements IContactTypeViewModel, IActivityClientViewModel
 
 #Region "Line Manager/Linked subfields"

@@ -4,7 +4,6 @@ Imports System.ComponentModel
 
 Partial Public Class TuitionApplicantViewModel
 
-  Inherits PupilActivityViewModel
 
 #Region "Design Properties : ActivityPlan"
 

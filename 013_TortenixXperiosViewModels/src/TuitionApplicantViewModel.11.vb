@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.DataProxy
 Imports System.Xml.Serialization
 Partial Public Class TuitionApplicantViewModel
-    Inherits PupilActivityViewModel
 #Region "Derived Methods & Properties"
 #Region "Parent Methods & Properties"
 #End Region

@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Core.TortenixCoreEnums
 
 Partial Public Class TuitionApplicantViewModel
-    Inherits PupilActivityViewModel
 
 #Region "EVENTS"
 
@@ -106,59 +105,8 @@ Partial Public Class TuitionApplicantViewModel
 
 #Region "ProgressedFrom_Subsidy"
 
-    <VSEditor("tblTuitionApplicant", "Subsidy")>
-    Public ReadOnly Property ProgressedFrom_Subsidy As Guid?
-        Get
-            ' Guid.Empty is a non-null value, so in a preview the field counts as present and
-            ' stays visible.
-            If DesignMode() Then Return Guid.Empty ' Provisional Mock Data
 
-            Dim nLK = ProgressedFrom_TuitionApplicantLK
 
-            If nLK Is Nothing Then
-                ' For Guid? the missing case stays a real null, unlike the Decimal and Single
-                ' fields, so the _Visible rule can test it with Is Nothing.
-                Return Nothing
-            Else
-                Return nLK.Subsidy
-            End If
-
-        End Get
-    End Property
-
-    Public ReadOnly Property ProgressedFrom_Subsidy_Label As String
-        Get
-            Dim fF = ""
-            If UserGetLabelDsc("ProgressedFrom_Subsidy", fF) = False Then
-                fF = XperiosLanguage.GetLanguageString("Subsidy", "Subsidy")
-            End If
-            Return fF
-        End Get
-    End Property
-
-    Public ReadOnly Property ProgressedFrom_Subsidy_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("ProgressedFrom_Subsidy")
-                Case CheckVisibilityEnum.Hide
-                    Return False
-                Case CheckVisibilityEnum.Show
-                    Return True
-                Case Else
-                    Select Case Me.ViewMode
-                        Case ViewModeEnum.View
-                            ' Only null hides the field in View mode; any Guid value shows it.
-                            If ProgressedFrom_Subsidy Is Nothing Then
-                                Return False
-                            Else
-                                Return True
-                            End If
-                        Case Else
-                            Return True
-                    End Select
-            End Select
-
-        End Get
-    End Property
 
 #End Region
 
@@ -229,123 +177,16 @@ Partial Public Class TuitionApplicantViewModel
 
 #Region "ProgressedFrom_DiscountDsc"
 
-    <VSEditor("tblTuitionApplicant", "DiscountDsc", MaxLength:=255)>
-    Public ReadOnly Property ProgressedFrom_DiscountDsc As String
-        Get
-            If DesignMode() Then Return "(DiscountDsc Value)"
 
-            Dim nLK = ProgressedFrom_TuitionApplicantLK
 
-            If nLK Is Nothing Then
-                ' For string fields a missing earlier application gives Nothing rather than "".
-                ' Callers that concatenate or measure the value have to allow for that.
-                Return Nothing
-            Else
-                Return nLK.DiscountDsc
-            End If
-
-        End Get
-    End Property
-
-    Public ReadOnly Property ProgressedFrom_DiscountDsc_Label As String
-        Get
-            Dim fF = ""
-            If UserGetLabelDsc("ProgressedFrom_DiscountDsc", fF) = False Then
-                fF = XperiosLanguage.GetLanguageString("DiscountDsc", "Discount")
-            End If
-            Return fF
-        End Get
-    End Property
-
-    Public ReadOnly Property ProgressedFrom_DiscountDsc_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("ProgressedFrom_DiscountDsc")
-                Case CheckVisibilityEnum.Hide
-                    Return False
-                Case CheckVisibilityEnum.Show
-                    Return True
-                Case Else
-                    Select Case Me.ViewMode
-                        Case ViewModeEnum.View
-                            ' In VB, comparing Nothing with "" by = gives True, so a missing
-                            ' earlier application and an empty description both hide the field in
-                            ' View mode. A test with Is Nothing would only hide the missing case.
-                            If ProgressedFrom_DiscountDsc = "" Then
-                                Return False
-                            Else
-                                Return True
-                            End If
-                        Case Else
-                            Return True
-                    End Select
-            End Select
-
-        End Get
-    End Property
 
 #End Region
 
 #Region "ProgressedFrom_Discount"
 
-    <VSEditor("tblTuitionApplicant", "Discount")>
-    Public ReadOnly Property ProgressedFrom_Discount As Decimal
-        Get
-            If DesignMode() Then Return 1
 
-            Dim nLK = ProgressedFrom_TuitionApplicantLK
 
-            If nLK Is Nothing Then
-                Return Nothing
-            Else
-                Return nLK.Discount
-            End If
 
-        End Get
-    End Property
-
-    Public ReadOnly Property ProgressedFrom_Discount_Formatted As String
-        Get
-            Dim fF = ""
-            If UserGetFormattedValue("ProgressedFrom_Discount", fF) = False Then
-                fF = String.Format("{0:c}", ProgressedFrom_Discount)
-            End If
-
-            Return fF
-        End Get
-    End Property
-
-    Public ReadOnly Property ProgressedFrom_Discount_Label As String
-        Get
-            Dim fF = ""
-            If UserGetLabelDsc("ProgressedFrom_Discount", fF) = False Then
-                fF = XperiosLanguage.GetLanguageString("Discount", "Discount")
-            End If
-            Return fF
-        End Get
-    End Property
-
-    Public ReadOnly Property ProgressedFrom_Discount_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("ProgressedFrom_Discount")
-                Case CheckVisibilityEnum.Hide
-                    Return False
-                Case CheckVisibilityEnum.Show
-                    Return True
-                Case Else
-                    Select Case Me.ViewMode
-                        Case ViewModeEnum.View
-                            If ProgressedFrom_Discount = 0 Then
-                                Return False
-                            Else
-                                Return True
-                            End If
-                        Case Else
-                            Return True
-                    End Select
-            End Select
-
-        End Get
-    End Property
 
 #End Region
 
@@ -923,179 +764,23 @@ Partial Public Class TuitionApplicantViewModel
 
 #Region "ProgressedFrom_Narrative"
 
-    <VSEditor("tblTuitionApplicant", "Narrative", MaxLength:=255)>
-    Public ReadOnly Property ProgressedFrom_Narrative As String
-        Get
-            If DesignMode() Then Return "(Narrative Value)"
 
-            Dim nLK = ProgressedFrom_TuitionApplicantLK
 
-            If nLK Is Nothing Then
-                Return Nothing
-            Else
-                Return nLK.Narrative
-            End If
-
-        End Get
-    End Property
-
-    Public ReadOnly Property ProgressedFrom_Narrative_Label As String
-        Get
-            Dim fF = ""
-            If UserGetLabelDsc("ProgressedFrom_Narrative", fF) = False Then
-                fF = XperiosLanguage.GetLanguageString("Narrative", "Narrative")
-            End If
-            Return fF
-        End Get
-    End Property
-
-    Public ReadOnly Property ProgressedFrom_Narrative_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("ProgressedFrom_Narrative")
-                Case CheckVisibilityEnum.Hide
-                    Return False
-                Case CheckVisibilityEnum.Show
-                    Return True
-                Case Else
-                    Select Case Me.ViewMode
-                        Case ViewModeEnum.View
-                            If ProgressedFrom_Narrative = "" Then
-                                Return False
-                            Else
-                                Return True
-                            End If
-                        Case Else
-                            Return True
-                    End Select
-            End Select
-
-        End Get
-    End Property
 
 #End Region
 
 #Region "ProgressedFrom_FinishDate"
 
-    <VSEditor("tblTuitionApplicant", "FinishDate")>
-    Public ReadOnly Property ProgressedFrom_FinishDate As Date?
-        Get
-            ' CDate parses this string with the current culture to give a fixed mock date for
-            ' previews.
-            If DesignMode() Then Return CDate("01-Jan-2000")
 
-            Dim nLK = ProgressedFrom_TuitionApplicantLK
 
-            If nLK Is Nothing Then
-                ' Date? stays null when the earlier application is missing, so the formatted text
-                ' is empty and the View-mode rule hides the field.
-                Return Nothing
-            Else
-                Return nLK.FinishDate
-            End If
 
-        End Get
-    End Property
-
-    Public ReadOnly Property ProgressedFrom_FinishDate_Formatted As String
-        Get
-            Dim fF = ""
-            If UserGetFormattedValue("ProgressedFrom_FinishDate", fF) = False Then
-                ' The empty Then branch leaves fF as "", so a null date formats as empty text
-                ' rather than as a default date.
-                If Me.ProgressedFrom_FinishDate Is Nothing Then
-                Else
-                    ' The date is formatted with the thread's CurrentUICulture, while the currency
-                    ' fields use the thread's CurrentCulture; the two settings can differ. The
-                    ' month abbreviation follows the UI culture and "yy" drops the century, so the
-                    ' design-time mock date gives "01-Jan-00" under an English UI culture.
-                    fF = String.Format(System.Threading.Thread.CurrentThread.CurrentUICulture, "{0:dd-MMM-yy}", ProgressedFrom_FinishDate)
-                End If
-            End If
-
-            Return fF
-        End Get
-    End Property
-
-    Public ReadOnly Property ProgressedFrom_FinishDate_Label As String
-        Get
-            Dim fF = ""
-            If UserGetLabelDsc("ProgressedFrom_FinishDate", fF) = False Then
-                fF = XperiosLanguage.GetLanguageString("FinishDate", "Finish Date")
-            End If
-            Return fF
-        End Get
-    End Property
-
-    Public ReadOnly Property ProgressedFrom_FinishDate_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("ProgressedFrom_FinishDate")
-                Case CheckVisibilityEnum.Hide
-                    Return False
-                Case CheckVisibilityEnum.Show
-                    Return True
-                Case Else
-                    Select Case Me.ViewMode
-                        Case ViewModeEnum.View
-                            ' A null date hides the field in View mode; any stored date, however
-                            ' early, shows it.
-                            If ProgressedFrom_FinishDate Is Nothing Then
-                                Return False
-                            Else
-                                Return True
-                            End If
-                        Case Else
-                            Return True
-                    End Select
-            End Select
-
-        End Get
-    End Property
 
 #End Region
 
 #Region "ProgressedFrom_LeaveRequestNotificationDate"
 
-    <VSEditor("tblTuitionApplicant", "LeaveRequestNotificationDate")>
-    Public ReadOnly Property ProgressedFrom_LeaveRequestNotificationDate As Date?
-        Get
-            If DesignMode() Then Return CDate("01-Jan-2000")
 
-            Dim nLK = ProgressedFrom_TuitionApplicantLK
 
-            If nLK Is Nothing Then
-                Return Nothing
-            Else
-                Return nLK.LeaveRequestNotificationDate
-            End If
-
-        End Get
-    End Property
-
-    Public ReadOnly Property ProgressedFrom_LeaveRequestNotificationDate_Formatted As String
-        Get
-            Dim fF = ""
-            If UserGetFormattedValue("ProgressedFrom_LeaveRequestNotificationDate", fF) = False Then
-                If Me.ProgressedFrom_LeaveRequestNotificationDate Is Nothing Then
-                Else
-                    ' The same formatting rules as FinishDate apply: UI culture, two-digit year,
-                    ' and empty text for a null date.
-                    fF = String.Format(System.Threading.Thread.CurrentThread.CurrentUICulture, "{0:dd-MMM-yy}", ProgressedFrom_LeaveRequestNotificationDate)
-                End If
-            End If
-
-            Return fF
-        End Get
-    End Property
-
-    Public ReadOnly Property ProgressedFrom_LeaveRequestNotificationDate_Label As String
-        Get
-            Dim fF = ""
-            If UserGetLabelDsc("ProgressedFrom_LeaveRequestNotificationDate", fF) = False Then
-                fF = XperiosLanguage.GetLanguageString("LeaveRequestNotificationDate", "Notification")
-            End If
-            Return fF
-        End Get
-    End Property
 
 #End Region
 

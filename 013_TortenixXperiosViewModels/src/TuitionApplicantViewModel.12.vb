@@ -7,8 +7,7 @@ Imports Tortenix.Xperios.Core
 ''' Show wins. With Notspecified, read-only view hides a field whose value is empty and every other
 ''' view mode shows it. Any other setting hides the field.
 ''' </summary>
-Public Class TuitionApplicantViewModel
-    Inherits PupilActivityViewModel
+Public Partial Class TuitionApplicantViewModel
     Public ReadOnly Property ActivityRate_BillingMethod_Diary_Visible As Boolean
         Get
             ' The key passed here is the field's own name, the same pattern the label and

@@ -8,7 +8,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class TuitionApplicantViewModel
-    Inherits PupilActivityViewModel
 
     ''' <summary>
     ''' Labels, visibility flags and contact values for the applicant's venue contact. Every

@@ -7,7 +7,6 @@ Imports System.Text.Json.Serialization
 Imports Tortenix.Xperios.Models.ValueEnums
 
 Partial Public Class TuitionApplicantViewModel
-    Inherits PupilActivityViewModel
 
 #Region "Calculated Values"
 #Region "Calculated Values -- VenueContactID LK LK Default DB Fields"

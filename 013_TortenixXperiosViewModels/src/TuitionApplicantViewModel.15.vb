@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class TuitionApplicantViewModel
-    Inherits PupilActivityViewModel
 
 #Region "VenueContactID_Contact"
     ''' <summary>
@@ -627,11 +626,6 @@ Partial Public Class TuitionApplicantViewModel
 
 #End Region
 
-    'Ensure that the LKLoaded object for the structure is loaded before data is retrieved by the View
-    Public Function EnsureDebtor_DebtorLKLoadedAsync() As Task
-        Return Task.Run(Sub()
-                        End Sub)
-    End Function
 
 
 End Class

@@ -4,7 +4,6 @@ Imports Tortenix.Core.ViewModels
 Imports Tortenix.Core.ViewModels.TortenixCoreEnums
 Imports Tortenix.Xperios.Shared.ViewModels
 Partial Public Class TuitionApplicantViewModel
-    Inherits PupilActivityViewModel
 
     ''' <summary>
     ''' Resolves the bursary record for the Bursary1 ID. Returns Nothing when Bursary1 is Nothing,
@@ -95,57 +94,8 @@ Partial Public Class TuitionApplicantViewModel
         End Get
     End Property
 
-    <VSEditor("tblBursary", "BursaryDsc", MaxLength:=50)>
-    Public ReadOnly Property Bursary1_BursaryDsc As String
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return VSDesignModeDisplayValue("tblBursary", "BursaryDsc")
-            ElseIf Bursary1_BursaryLK Is Nothing Then
-                Return Nothing
-            Else
-                Return Bursary1_BursaryLK.BursaryDsc
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property Bursary1_BursaryDsc_Label As String
-        Get
-            Dim s = ""
-            ' A user-defined label, returned through s, takes priority. Otherwise the language
-            ' lookup for the key is used.
-            If UserGetLabelDsc("Bursary1_BursaryDsc", s) = True Then
-                Return s
-            Else
-                Return XperiosLanguage.GetLanguageString("BursaryDsc", "Bursary")
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property Bursary1_BursaryDsc_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Bursary1_BursaryDsc")
-                Case CheckVisibilityEnum.Hidden
-                    Return False
-                Case CheckVisibilityEnum.Visible
-                    Return True
-                ' In View mode the field is hidden when it has no text. In VB, comparing a string
-                ' with "" is also True for Nothing, so a missing bursary hides it too. Every other
-                ' mode always shows the field, so it can be filled in.
-                Case CheckVisibilityEnum.VisibleIfDataPresent
-                    If ViewMode = ViewModeEnum.View Then
-                        If Bursary1_BursaryDsc = "" Then
-                            Return False
-                        Else : Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-                ' Any visibility result not handled above hides the field.
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
     <VSEditor("tblBursary", "Archive")>
     Public ReadOnly Property Bursary1_Archive As Boolean
@@ -162,36 +112,7 @@ Partial Public Class TuitionApplicantViewModel
         End Get
     End Property
 
-    Public ReadOnly Property Bursary1_Archive_Label As String
-        Get
-            Dim s = ""
-            If UserGetLabelDsc("Bursary1_Archive", s) = True Then
-                Return s
-            Else
-                Return XperiosLanguage.GetLanguageString("Archive", "Archive")
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property Bursary1_Archive_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Bursary1_Archive")
-                Case CheckVisibilityEnum.Hidden
-                    Return False
-                Case CheckVisibilityEnum.Visible
-                    Return True
-                ' A Boolean always has a value, so VisibleIfDataPresent shows this field in every
-                ' view mode. The inner Select only has Case Else.
-                Case CheckVisibilityEnum.VisibleIfDataPresent
-                    Select Case ViewMode
-                        Case Else
-                            Return True
-                    End Select
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
 
     ''' <summary>
@@ -266,53 +187,8 @@ Partial Public Class TuitionApplicantViewModel
         End Get
     End Property
 
-    <VSEditor("tblBursary", "BursaryDsc", MaxLength:=50)>
-    Public ReadOnly Property Bursary2_BursaryDsc As String
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return VSDesignModeDisplayValue("tblBursary", "BursaryDsc")
-            ElseIf Bursary2_BursaryLK Is Nothing Then
-                Return Nothing
-            Else
-                Return Bursary2_BursaryLK.BursaryDsc
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property Bursary2_BursaryDsc_Label As String
-        Get
-            Dim s = ""
-            If UserGetLabelDsc("Bursary2_BursaryDsc", s) = True Then
-                Return s
-            Else
-                Return XperiosLanguage.GetLanguageString("BursaryDsc", "Bursary")
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property Bursary2_BursaryDsc_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Bursary2_BursaryDsc")
-                Case CheckVisibilityEnum.Hidden
-                    Return False
-                Case CheckVisibilityEnum.Visible
-                    Return True
-                ' Hidden only in View mode when the description is empty or missing. Editing modes
-                ' always show it.
-                Case CheckVisibilityEnum.VisibleIfDataPresent
-                    If ViewMode = ViewModeEnum.View Then
-                        If Bursary2_BursaryDsc = "" Then
-                            Return False
-                        Else : Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
     <VSEditor("tblBursary", "Archive")>
     Public ReadOnly Property Bursary2_Archive As Boolean
@@ -328,38 +204,8 @@ Partial Public Class TuitionApplicantViewModel
         End Get
     End Property
 
-    Public ReadOnly Property Bursary2_Archive_Label As String
-        Get
-            Dim s = ""
-            If UserGetLabelDsc("Bursary2_Archive", s) = True Then
-                Return s
-            Else
-                Return XperiosLanguage.GetLanguageString("Archive", "Archive")
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property Bursary2_Archive_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Bursary2_Archive")
-                Case CheckVisibilityEnum.Hidden
-                    Return False
-                Case CheckVisibilityEnum.Visible
-                    Return True
-                ' A Boolean always counts as present, so this shows in every view mode.
-                Case CheckVisibilityEnum.VisibleIfDataPresent
-                    Select Case ViewMode
-                        Case Else
-                            Return True
-                    End Select
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
-    Public Async Function EnsureVenueContactID_ContactLKLoadedAsync() As Task
-    End Function
 
 
     ''' <summary>
@@ -418,408 +264,30 @@ Partial Public Class TuitionApplicantViewModel
         End Get
     End Property
 
-    <VSEditor("tblContact", "ContactName", MaxLength:=100)>
-    Public ReadOnly Property VenueContactID_ContactName As String
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return VSDesignModeDisplayValue("tblContact", "ContactName")
-            ElseIf VenueContactID_ContactLK Is Nothing Then
-                Return Nothing
-            Else
-                Return VenueContactID_ContactLK.ContactName
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property VenueContactID_ContactName_Label As String
-        Get
-            Dim s = ""
-            If UserGetLabelDsc("VenueContactID_ContactName", s) = True Then
-                Return s
-            Else
-                Return XperiosLanguage.GetLanguageString("ContactName", "Contact Name")
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property VenueContactID_ContactName_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("VenueContactID_ContactName")
-                Case CheckVisibilityEnum.Hidden
-                    Return False
-                Case CheckVisibilityEnum.Visible
-                    Return True
-                Case CheckVisibilityEnum.VisibleIfDataPresent
-                    ' In View mode the field is hidden while the contact is unloaded, because ""
-                    ' also matches Nothing. It can appear once the contact has loaded.
-                    If ViewMode = ViewModeEnum.View Then
-                        If VenueContactID_ContactName = "" Then
-                            Return False
-                        Else : Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
-    <VSEditor("tblContact", "Individual")>
-    Public ReadOnly Property VenueContactID_Individual As Boolean
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return False
-            ElseIf VenueContactID_ContactLK Is Nothing Then
-                ' Nothing becomes False for a Boolean, so an unloaded contact reads as not an
-                ' individual.
-                Return Nothing
-            Else
-                Return VenueContactID_ContactLK.Individual
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property VenueContactID_Individual_Label As String
-        Get
-            Dim s = ""
-            If UserGetLabelDsc("VenueContactID_Individual", s) = True Then
-                Return s
-            Else
-                Return XperiosLanguage.GetLanguageString("Individual", "Individual")
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property VenueContactID_Individual_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("VenueContactID_Individual")
-                Case CheckVisibilityEnum.Hidden
-                    Return False
-                Case CheckVisibilityEnum.Visible
-                    Return True
-                ' Boolean values always count as present, so this field shows in every view mode.
-                Case CheckVisibilityEnum.VisibleIfDataPresent
-                    Select Case ViewMode
-                        Case Else
-                            Return True
-                    End Select
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
-    <VSEditor("tblContact", "Title", MaxLength:=10)>
-    Public ReadOnly Property VenueContactID_Title As String
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return VSDesignModeDisplayValue("tblContact", "Title")
-            ElseIf VenueContactID_ContactLK Is Nothing Then
-                Return Nothing
-            Else
-                Return VenueContactID_ContactLK.Title
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property VenueContactID_Title_Label As String
-        Get
-            Dim s = ""
-            If UserGetLabelDsc("VenueContactID_Title", s) = True Then
-                Return s
-            Else
-                Return XperiosLanguage.GetLanguageString("Title", "Title")
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property VenueContactID_Title_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("VenueContactID_Title")
-                Case CheckVisibilityEnum.Hidden
-                    Return False
-                Case CheckVisibilityEnum.Visible
-                    Return True
-                Case CheckVisibilityEnum.VisibleIfDataPresent
-                    ' In View mode the title stays hidden when it is empty or the contact is not
-                    ' loaded. Other modes always show it.
-                    If ViewMode = ViewModeEnum.View Then
-                        If VenueContactID_Title = "" Then
-                            Return False
-                        Else : Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
-    <VSEditor("tblContact", "FirstName", MaxLength:=30)>
-    Public ReadOnly Property VenueContactID_FirstName As String
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return VSDesignModeDisplayValue("tblContact", "FirstName")
-            ElseIf VenueContactID_ContactLK Is Nothing Then
-                Return Nothing
-            Else
-                Return VenueContactID_ContactLK.FirstName
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property VenueContactID_FirstName_Label As String
-        Get
-            Dim s = ""
-            If UserGetLabelDsc("VenueContactID_FirstName", s) = True Then
-                Return s
-            Else
-                Return XperiosLanguage.GetLanguageString("FirstName", "First Name")
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property VenueContactID_FirstName_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("VenueContactID_FirstName")
-                Case CheckVisibilityEnum.Hidden
-                    Return False
-                Case CheckVisibilityEnum.Visible
-                    Return True
-                Case CheckVisibilityEnum.VisibleIfDataPresent
-                    ' Hidden in View mode when the first name is empty or the contact is not
-                    ' loaded.
-                    If ViewMode = ViewModeEnum.View Then
-                        If VenueContactID_FirstName = "" Then
-                            Return False
-                        Else : Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
-    <VSEditor("tblContact", "MiddleName", MaxLength:=30)>
-    Public ReadOnly Property VenueContactID_MiddleName As String
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return VSDesignModeDisplayValue("tblContact", "MiddleName")
-            ElseIf VenueContactID_ContactLK Is Nothing Then
-                Return Nothing
-            Else
-                Return VenueContactID_ContactLK.MiddleName
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property VenueContactID_MiddleName_Label As String
-        Get
-            Dim s = ""
-            If UserGetLabelDsc("VenueContactID_MiddleName", s) = True Then
-                Return s
-            Else
-                Return XperiosLanguage.GetLanguageString("MiddleName", "Middle Name")
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property VenueContactID_MiddleName_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("VenueContactID_MiddleName")
-                Case CheckVisibilityEnum.Hidden
-                    Return False
-                Case CheckVisibilityEnum.Visible
-                    Return True
-                Case CheckVisibilityEnum.VisibleIfDataPresent
-                    ' Hidden in View mode when the middle name is empty or the contact is not
-                    ' loaded.
-                    If ViewMode = ViewModeEnum.View Then
-                        If VenueContactID_MiddleName = "" Then
-                            Return False
-                        Else : Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
-    <VSEditor("tblContact", "LastName", MaxLength:=30)>
-    Public ReadOnly Property VenueContactID_LastName As String
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return VSDesignModeDisplayValue("tblContact", "LastName")
-            ElseIf VenueContactID_ContactLK Is Nothing Then
-                Return Nothing
-            Else
-                Return VenueContactID_ContactLK.LastName
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property VenueContactID_LastName_Label As String
-        Get
-            Dim s = ""
-            If UserGetLabelDsc("VenueContactID_LastName", s) = True Then
-                Return s
-            Else
-                Return XperiosLanguage.GetLanguageString("LastName", "Last Name")
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property VenueContactID_LastName_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("VenueContactID_LastName")
-                Case CheckVisibilityEnum.Hidden
-                    Return False
-                Case CheckVisibilityEnum.Visible
-                    Return True
-                Case CheckVisibilityEnum.VisibleIfDataPresent
-                    ' Hidden in View mode when the last name is empty or the contact is not
-                    ' loaded.
-                    If ViewMode = ViewModeEnum.View Then
-                        If VenueContactID_LastName = "" Then
-                            Return False
-                        Else : Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
-    <VSEditor("tblContact", "KnownAs", MaxLength:=100)>
-    Public ReadOnly Property VenueContactID_KnownAs As String
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return VSDesignModeDisplayValue("tblContact", "KnownAs")
-            ElseIf VenueContactID_ContactLK Is Nothing Then
-                Return Nothing
-            Else
-                Return VenueContactID_ContactLK.KnownAs
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property VenueContactID_KnownAs_Label As String
-        Get
-            Dim s = ""
-            If UserGetLabelDsc("VenueContactID_KnownAs", s) = True Then
-                Return s
-            Else
-                Return XperiosLanguage.GetLanguageString("KnownAs", "Known As")
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property VenueContactID_KnownAs_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("VenueContactID_KnownAs")
-                Case CheckVisibilityEnum.Hidden
-                    Return False
-                Case CheckVisibilityEnum.Visible
-                    Return True
-                Case CheckVisibilityEnum.VisibleIfDataPresent
-                    ' Hidden in View mode when the known-as name is empty or the contact is not
-                    ' loaded.
-                    If ViewMode = ViewModeEnum.View Then
-                        If VenueContactID_KnownAs = "" Then
-                            Return False
-                        Else : Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
-    <VSEditor("tblContact", "Email", MaxLength:=100)>
-    Public ReadOnly Property VenueContactID_Email As String
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return VSDesignModeDisplayValue("tblContact", "Email")
-            ElseIf VenueContactID_ContactLK Is Nothing Then
-                Return Nothing
-            Else
-                Return VenueContactID_ContactLK.Email
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property VenueContactID_Email_Label As String
-        Get
-            Dim s = ""
-            If UserGetLabelDsc("VenueContactID_Email", s) = True Then
-                Return s
-            Else
-                Return XperiosLanguage.GetLanguageString("Email", "Email")
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property VenueContactID_Email_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("VenueContactID_Email")
-                Case CheckVisibilityEnum.Hidden
-                    Return False
-                Case CheckVisibilityEnum.Visible
-                    Return True
-                Case CheckVisibilityEnum.VisibleIfDataPresent
-                    ' Hidden in View mode when the email is empty or the contact is not loaded.
-                    If ViewMode = ViewModeEnum.View Then
-                        If VenueContactID_Email = "" Then
-                            Return False
-                        Else : Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
-    <VSEditor("tblContact", "WorkEmail", MaxLength:=100)>
-    Public ReadOnly Property VenueContactID_WorkEmail As String
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return VSDesignModeDisplayValue("tblContact", "WorkEmail")
-            ElseIf VenueContactID_ContactLK Is Nothing Then
-                Return Nothing
-            Else
-                Return VenueContactID_ContactLK.WorkEmail
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property VenueContactID_WorkEmail_Label As String
-        Get
-            Dim s = ""
-            If UserGetLabelDsc("VenueContactID_WorkEmail", s) = True Then
-                Return s
-            Else
-                Return XperiosLanguage.GetLanguageString("WorkEmail", "Work Email")
-            End If
-        End Get
-    End Property
 
 End Class

@@ -12,8 +12,7 @@ Imports Tortenix.Xperios.Models
 ''' passed to the User* hooks is always the property name, so user rules must use those names
 ''' exactly.
 ''' </summary>
-Public Class TuitionApplicantViewModel
-    Inherits PupilActivityViewModel
+Public Partial Class TuitionApplicantViewModel
 
 
     ''' <summary>

@@ -9,7 +9,6 @@ Imports VelneNor.SDK
 Imports VelneNor.SDK.Models
 
 Partial Public Class TuitionApplicantViewModel
-    Inherits PupilActivityViewModel
 
 #Region "Debtor_Key_Fields"
 

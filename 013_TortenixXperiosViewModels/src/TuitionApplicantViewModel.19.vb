@@ -10,7 +10,7 @@ Imports System.Text.Json
 Imports Tortenix.Xperios.Client
 Imports VelneNor.SDK.Models
 
-Partial Public Class TuitionApplicantViewModel : Inherits PupilActivityViewModel
+Partial Public Class TuitionApplicantViewModel
 
     ''' <summary>
     ''' Tortenix.Xperios.Core.TuitionApplicantFields.Term1InvoiceLineID_SubsidyAmt Name - SubsidyAmt

@@ -2,44 +2,10 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class TuitionApplicantViewModel
-    Inherits PupilActivityViewModel
 
 
 #Region "Booker"
 
-    Public Overrides Property Booker As Nullable(Of System.Guid)
-        Get
-        End Get
-        Set(ByVal value As Nullable(Of System.Guid))
-            ' Every setter in this class follows the same sequence. Without an ItemModel the
-            ' assignment is dropped entirely: nothing is stored, no notification is raised and
-            ' no modified flag is set.
-            If ItemModel IsNot Nothing Then
-                ' This is read before ChangePropertyValue runs, so PropertyModified receives
-                ' the value as it was before this assignment.
-                Dim old_value = ItemModel.Booker
-                ' Notifications fire only when ChangePropertyValue returns True.
-                ' Booker_Visible and Booker_BookerLK are raised together with Booker so that
-                ' bindings on those dependent properties re-read them.
-                If ChangePropertyValue(ItemModel.Booker, value, NameOf(Booker)) Then
-                    RaisePropertyChanged(NameOf(Booker))
-                    RaisePropertyChanged(NameOf(Booker_Visible))
-                    RaisePropertyChanged(NameOf(Booker_BookerLK))
-                End If
-                ' This step and the three after it run on every assignment, including one that
-                ' ChangePropertyValue reports as unchanged. Assigning the current value again
-                ' therefore still flags the record, the view model and its collection as
-                ' modified.
-                ItemModel.MarkAsModified()
-                ' ParentCollection is only touched while Attached is True.
-                If Attached Then ParentCollection.Modified = True
-                Modified = True
-                ' This is the last step, so the model and both modified flags are already set
-                ' when it runs.
-                PropertyModified(NameOf(Booker), old_value, True)
-            End If
-        End Set
-    End Property
 
     Public Overrides ReadOnly Property Booker_Label As String
         Get

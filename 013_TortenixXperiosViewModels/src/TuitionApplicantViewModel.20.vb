@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public Class TuitionApplicantViewModel
-  Inherits PupilActivityViewModel
 
   ''' <summary>
   ''' Each invoice-line column appears as three properties: the value, a _Label and a _Visible.

@@ -7,8 +7,7 @@ Imports Tortenix.Xperios.Core
 ''' visibility rule first asks a user hook, keyed by a literal string, and only falls back to the
 ''' built-in rule when the hook reports nothing.
 ''' </summary>
-Public Class TuitionApplicantViewModel
-    Inherits PupilActivityViewModel
+Public Partial Class TuitionApplicantViewModel
 
 #Region "LKHire"
 

@@ -7,8 +7,7 @@ Imports Tortenix.Xperios.Models
 ''' and, for most, a _Visible getter. The user-code keys passed to UserCodeCheckVisibility and
 ''' UserGetLabelDsc are the property names, such as "HireID_AcademicYear".
 ''' </summary>
-Public Class TuitionApplicantViewModel
-    Inherits PupilActivityViewModel
+Public Partial Class TuitionApplicantViewModel
 
 #Region "HireID_TuitionApplicantView"
     ''' <summary>

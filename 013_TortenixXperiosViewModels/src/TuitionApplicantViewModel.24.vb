@@ -6,8 +6,7 @@ Imports Tortenix.Xperios.Core
 ''' _Visible and sometimes _Formatted companions. All of these check the user override first and
 ''' fall back to the built-in rule.
 ''' </summary>
-Public Class TuitionApplicantViewModel
-    Inherits PupilActivityViewModel
+Public Partial Class TuitionApplicantViewModel
 
 #Region "Hire"
     Public ReadOnly Property HireID_ServiceTypeDsc_Visible() As Boolean

@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class TuitionApplicantViewModel
-    Inherits PupilActivityViewModel
 
     ''' <summary>
     ''' Each field from a linked record has a value getter read through a lookup view model,

@@ -6,7 +6,6 @@ Imports System.Net.Http.Json
 Imports Tortenix.Xperios.Models.Enumerations
 
 Partial Public Class TuitionApplicantViewModel
-Inherits PupilActivityViewModel
 
 	''' <summary>
 	''' These read-only fields mirror the selected prospectus item and pupil lookups, so none of

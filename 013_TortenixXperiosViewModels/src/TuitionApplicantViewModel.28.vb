@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public Class TuitionApplicantViewModel
-    Inherits PupilActivityViewModel
 
     ''' <summary>
     ''' Every field here follows one pattern: a read-only value taken from the linked pupil record,

@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Models.CoreClasses
 
 Partial Public Class TuitionApplicantViewModel
-    Inherits PupilActivityViewModel
 
 #Region "PupilID_ZendevioContactID"
     ''' <summary>

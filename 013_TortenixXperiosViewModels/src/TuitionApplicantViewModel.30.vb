@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class TuitionApplicantViewModel
-    Inherits Tortenix.Xperios.ViewModels.PupilActivityViewModel
 
     ''' <summary>
     ''' Gets the visibility of the service type category group.

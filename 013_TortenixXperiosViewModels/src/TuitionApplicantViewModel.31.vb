@@ -11,8 +11,7 @@ Imports Tortenix.Xperios.Core
 ''' ServiceType_ServiceTypeLK, each with a label, an optional formatted value and a visibility rule,
 ''' and adds nothing writable.
 ''' </summary>
-Public Class TuitionApplicantViewModel
-    Inherits PupilActivityViewModel
+Public Partial Class TuitionApplicantViewModel
 
 
 #Region " Properties from aggregated table tblServiceType "

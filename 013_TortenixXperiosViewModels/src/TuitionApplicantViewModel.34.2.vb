@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class TuitionApplicantViewModel
-    Inherits PupilActivityViewModel
 
     ''' <summary>
     ''' Every field in this class follows one pattern: a read-only value taken from the linked
@@ -735,80 +734,9 @@ Partial Public Class TuitionApplicantViewModel
         End Get
     End Property
 
-    Public ReadOnly Property PupilID_ZendevioContactID_Visible() As Boolean
-        Get
-            Select Case Me.UserCodeCheckVisibility("PupilID_ZendevioContactID")
-                Case CheckVisibilityEnum.Hidden
-                    Return False
-                Case CheckVisibilityEnum.Visible
-                    Return True
-                Case CheckVisibilityEnum.VisibleOnInsert
-                    If (Me.ViewMode = ViewModeEnum.Insert) Then
-                        ' The contact ID counts as empty only when it has no value. Any Guid
-                        ' value counts as present.
-                        If (Me.PupilID_ZendevioContactID Is Nothing) Then
-                            Return False
-                        Else
-                            Return True
-                        End If
-                    Else
-                        Return True
-                    End If
-            End Select
 
-            Return False
-        End Get
-    End Property
 
-    ''' <summary>
-    ''' Design mode shows this flag as False.
-    ''' </summary>
-    <Tortenix.Core.VSEditor("tblContact", "BlockAllCommunication")>
-    Public ReadOnly Property PupilID_BlockAllCommunication() As Boolean
-        Get
-            If (Bootstrapper.IsDesignMode = True) Then Return False
-            Dim pid As LKPupilViewModel = Me.PupilID_PupilLK
-            ' A Boolean cannot be Nothing, so an unlinked pupil shows as False rather than
-            ' blank. The flag value alone cannot tell "not set" apart from "no pupil".
-            If (pid Is Nothing) Then Return False
-            Return pid.BlockAllCommunication
-        End Get
-    End Property
 
-    Public ReadOnly Property PupilID_BlockAllCommunication_Label() As String
-        Get
-            Dim sReturn As String = ""
-
-            If (UserGetLabelDsc("PupilID_BlockAllCommunication", sReturn) = False) Then
-                Return XperiosLanguage.GetLanguageString("BlockAllCommunication", "Block All Communication")
-            End If
-
-            Return sReturn
-        End Get
-    End Property
-
-    Public ReadOnly Property PupilID_BlockAllCommunication_Visible() As Boolean
-        Get
-            Select Case Me.UserCodeCheckVisibility("PupilID_BlockAllCommunication")
-                ' Hidden is the only setting that hides this flag.
-                Case CheckVisibilityEnum.Hidden
-                    Return False
-                Case CheckVisibilityEnum.Visible
-                    Return True
-                Case CheckVisibilityEnum.VisibleOnInsert
-                    ' A Boolean flag has no empty value to test, so under VisibleOnInsert this
-                    ' field shows in every view mode. The Insert and Remove case returns True,
-                    ' and so does the line after the inner Select.
-                    Select Case Me.ViewMode
-                        Case ViewModeEnum.Insert, ViewModeEnum.Remove
-                            Return True
-                    End Select
-                    Return True
-            End Select
-
-            Return False
-        End Get
-    End Property
 
     <Tortenix.Core.VSEditor("tblPupil", "Archive")>
     Public ReadOnly Property PupilID_Archive() As Boolean
@@ -821,106 +749,11 @@ Partial Public Class TuitionApplicantViewModel
         End Get
     End Property
 
-    Public ReadOnly Property PupilID_Archive_Label() As String
-        Get
-            Dim sReturn As String = ""
 
-            If (UserGetLabelDsc("PupilID_Archive", sReturn) = False) Then
-                Return XperiosLanguage.GetLanguageString("Archive", "Archive")
-            End If
 
-            Return sReturn
-        End Get
-    End Property
 
-    Public ReadOnly Property PupilID_Archive_Visible() As Boolean
-        Get
-            Select Case Me.UserCodeCheckVisibility("PupilID_Archive")
-                ' Hidden is the only setting that hides the Archive flag.
-                Case CheckVisibilityEnum.Hidden
-                    Return False
-                Case CheckVisibilityEnum.Visible
-                    Return True
-                Case CheckVisibilityEnum.VisibleOnInsert
-                    ' As with BlockAllCommunication, VisibleOnInsert never hides the Archive
-                    ' flag, because every view mode ends in Return True.
-                    Select Case Me.ViewMode
-                        Case ViewModeEnum.Insert, ViewModeEnum.Remove
-                            Return True
-                    End Select
-                    Return True
-            End Select
 
-            Return False
-        End Get
-    End Property
 
-    <Tortenix.Core.VSEditor("tblPupil", "Contact2IncludeInCorrespondence")>
-    Public ReadOnly Property PupilID_Contact2IncludeInCorrespondence() As Boolean
-        Get
-            If (Bootstrapper.IsDesignMode = True) Then Return False
-            Dim pid As LKPupilViewModel = Me.PupilID_PupilLK
-            ' An unlinked pupil reads as False here, the same as an explicit no.
-            If (pid Is Nothing) Then Return False
-            Return pid.Contact2IncludeInCorrespondence
-        End Get
-    End Property
 
-    Public ReadOnly Property PupilID_Contact2IncludeInCorrespondence_Label() As String
-        Get
-            Dim sReturn As String = ""
-
-            If (UserGetLabelDsc("PupilID_Contact2IncludeInCorrespondence", sReturn) = False) Then
-                Return XperiosLanguage.GetLanguageString("Contact2IncludeInCorrespondence", "Contact 2Include In Correspondence")
-            End If
-
-            Return sReturn
-        End Get
-    End Property
-
-    Public ReadOnly Property PupilID_Contact2IncludeInCorrespondence_Visible() As Boolean
-        Get
-            Select Case Me.UserCodeCheckVisibility("PupilID_Contact2IncludeInCorrespondence")
-                ' Hidden is the only setting that hides this flag.
-                Case CheckVisibilityEnum.Hidden
-                    Return False
-                Case CheckVisibilityEnum.Visible
-                    Return True
-                Case CheckVisibilityEnum.VisibleOnInsert
-                    ' The same rule as the other flags applies: VisibleOnInsert leaves
-                    ' Contact2IncludeInCorrespondence visible whatever the view mode.
-                    Select Case Me.ViewMode
-                        Case ViewModeEnum.Insert, ViewModeEnum.Remove
-                            Return True
-                    End Select
-                    Return True
-            End Select
-
-            Return False
-        End Get
-    End Property
-
-    <Tortenix.Core.VSEditor("tblPupil", "MatureStudent")>
-    Public ReadOnly Property PupilID_MatureStudent() As Boolean
-        Get
-            If (Bootstrapper.IsDesignMode = True) Then Return False
-            Dim pid As LKPupilViewModel = Me.PupilID_PupilLK
-            ' An unlinked pupil reads as not a mature student.
-            If (pid Is Nothing) Then Return False
-            Return pid.MatureStudent
-        End Get
-    End Property
-
-    Public ReadOnly Property PupilID_MatureStudent_Label() As String
-        Get
-            Dim sReturn As String = ""
-
-            If (UserGetLabelDsc("PupilID_MatureStudent", sReturn) = False) Then
-                Return XperiosLanguage.GetLanguageString("MatureStudent", "Mature Student")
-            End If
-
-            Return sReturn
-        End Get
-    End Property
 
 End Class

@@ -21,8 +21,7 @@ Imports Tortenix.Xperios.Models
 ''' over the translation. Some fields add a formatted getter. The visibility getter lets the
 ''' user's setting win over the view-mode default.
 ''' </summary>
-Public Class TuitionApplicantViewModel
-    Inherits PupilActivityViewModel
+Public Partial Class TuitionApplicantViewModel
 
 
 #Region "Subsidy fields"

@@ -5,7 +5,6 @@ Imports System.Threading
 
 Partial Public Class TuitionApplicantViewModel
 
-    Inherits PupilActivityViewModel
 
     Public ReadOnly Property TeacherID_BioText_Visible As Boolean
         Get

@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Models
 
 
 Partial Public Class TuitionApplicantViewModel
-    Inherits PupilActivityViewModel
 
 #Region "TeacherApp Components"
 #Region "Teacher Properties"

@@ -8,41 +8,7 @@ Imports Tortenix.Core
 Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class TuitionApplicantViewModel
-    Inherits Tortenix.Xperios.ViewModels.PupilActivityViewModel
 
-    ''' <summary>
-    ''' Every _Visible property follows the same order. A user-code override from
-    ''' UserCodeCheckVisibility decides first; UseDefault then applies the field's own rule, and
-    ''' any other enum value hides the field. Here the default hides an unset
-    ''' TeacherActivityType in Display mode only, so editing modes always show it.
-    ''' </summary>
-    Public ReadOnly Property ServiceType_TeacherActivityType_Visible() As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("ServiceType_TeacherActivityType")
-                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysHidden
-                    Return False
-                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysVisible
-                    Return True
-                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
-                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display Then
-
-                        If ServiceType_TeacherActivityType.HasValue Then
-                            Return True
-                        Else
-                            Return False
-                        End If
-
-                    Else
-                        Return True
-                    End If
-
-                Case Else
-                    ' Any CheckVisibilityEnum value other than the three handled ones hides
-                    ' the field.
-                    Return False
-            End Select
-        End Get
-    End Property
 
     <VSEditor("tblServiceType", "UseGenericEmailForSLA")>
     Public ReadOnly Property ServiceType_UseGenericEmailForSLA() As System.Boolean
@@ -183,46 +149,8 @@ Partial Public Class TuitionApplicantViewModel
         End Get
     End Property
 
-    <VSEditor("tblServiceType", "SignTandCsText", MaxLength:=4000)>
-    Public ReadOnly Property ServiceType_SignTandCsText() As System.String
-        Get
-            If Bootstrapper.IsDesignMode = True Then Return "(SignTandCsText Value)"
-            Dim l As LKServiceTypeViewModel = ServiceType_ServiceTypeLK
-            If l Is Nothing Then Return Nothing
 
-            Return l.SignTandCsText
-        End Get
-    End Property
 
-    Public ReadOnly Property ServiceType_SignTandCsText_Label() As String
-        Get
-            Dim label As String = ""
-            If (Me.UserGetLabelDsc("ServiceType_SignTandCsText", label)) = False Then
-                label = XperiosLanguage.GetLanguageString("SignTandCsText", "Sign Tand Cs Text")
-            End If
-            Return label
-        End Get
-    End Property
-
-    Public ReadOnly Property ServiceType_SignTandCsText_Visible() As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("ServiceType_SignTandCsText")
-                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysHidden
-                    Return False
-                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysVisible
-                    Return True
-                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
-                    If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display Then
-                        ' Nothing and "" both compare equal here, so an unresolved service
-                        ' type hides the text in Display mode.
-                        If ServiceType_SignTandCsText = "" Then Return False
-                    End If
-                    Return True
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
     <VSEditor("tblServiceType", "Archive")>
     Public ReadOnly Property ServiceType_Archive() As System.Boolean
@@ -235,39 +163,7 @@ Partial Public Class TuitionApplicantViewModel
         End Get
     End Property
 
-    Public ReadOnly Property ServiceType_Archive_Label() As String
-        Get
-            Dim label As String = ""
-            If (Me.UserGetLabelDsc("ServiceType_Archive", label)) = False Then
-                ' The language key "Archive" is shared with Subject_Archive_Label, so a
-                ' translation entry for it changes both labels.
-                label = XperiosLanguage.GetLanguageString("Archive", "Archive")
-            End If
-            Return label
-        End Get
-    End Property
 
-    Public ReadOnly Property ServiceType_Archive_Visible() As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("ServiceType_Archive")
-                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysHidden
-                    Return False
-                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysVisible
-                    Return True
-                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
-                    ' Both branches return True, so the Archive flag is visible in every view
-                    ' mode under UseDefault.
-                    Select Case Me.ViewMode
-                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.DisplayDetails
-                            Return True
-                        Case Else
-                            Return True
-                    End Select
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
     ''' <summary>
     ''' Resolves the Subject lookup row in a fixed order. A parent view model of exactly type
@@ -359,89 +255,11 @@ Partial Public Class TuitionApplicantViewModel
         End Get
     End Property
 
-    <VSEditor("tblSubject", "SubjectDsc", MaxLength:=30)>
-    Public ReadOnly Property Subject_SubjectDsc() As System.String
-        Get
-            If Bootstrapper.IsDesignMode = True Then Return "(SubjectDsc Value)"
-            Dim l As LKSubjectViewModel = Subject_SubjectLK
-            If l Is Nothing Then Return Nothing
 
-            Return l.SubjectDsc
-        End Get
-    End Property
 
-    Public ReadOnly Property Subject_SubjectDsc_Label() As String
-        Get
-            Dim label As String = ""
-            If (Me.UserGetLabelDsc("Subject_SubjectDsc", label)) = False Then
-                label = XperiosLanguage.GetLanguageString("SubjectDsc", "Subject")
-            End If
-            Return label
-        End Get
-    End Property
 
-    Public ReadOnly Property Subject_SubjectDsc_Visible() As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Subject_SubjectDsc")
-                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysHidden
-                    Return False
-                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysVisible
-                    Return True
-                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
-                    If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display Then
-                        ' Covers both a missing subject lookup and an empty description, since
-                        ' Nothing equals "" in this comparison.
-                        If Subject_SubjectDsc = "" Then Return False
-                    End If
-                    Return True
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
-    <VSEditor("tblSubject", "ResourceGroup")>
-    Public ReadOnly Property Subject_ResourceGroup() As System.Nullable(Of System.Guid)
-        Get
-            ' The designer gets a non-null Guid placeholder, whereas at runtime an unresolved
-            ' subject yields a null Nullable(Of Guid).
-            If Bootstrapper.IsDesignMode = True Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Dim l As LKSubjectViewModel = Subject_SubjectLK
-            If l Is Nothing Then Return Nothing
 
-            Return l.ResourceGroup
-        End Get
-    End Property
-
-    Public ReadOnly Property Subject_ResourceGroup_Label() As String
-        Get
-            Dim label As String = ""
-            If (Me.UserGetLabelDsc("Subject_ResourceGroup", label)) = False Then
-                label = XperiosLanguage.GetLanguageString("ResourceGroup", "Resource Group")
-            End If
-            Return label
-        End Get
-    End Property
-
-    Public ReadOnly Property Subject_ResourceGroup_Visible() As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Subject_ResourceGroup")
-                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysHidden
-                    Return False
-                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysVisible
-                    Return True
-                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
-                    If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display Then
-                        ' ResourceGroup is nullable, so a missing lookup and a stored null are
-                        ' treated alike and hidden in Display mode.
-                        If Subject_ResourceGroup Is Nothing Then Return False
-                    End If
-                    Return True
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
     <VSEditor("tblSubject", "Archive")>
     Public ReadOnly Property Subject_Archive() As System.Boolean
@@ -454,35 +272,7 @@ Partial Public Class TuitionApplicantViewModel
         End Get
     End Property
 
-    Public ReadOnly Property Subject_Archive_Label() As String
-        Get
-            Dim label As String = ""
-            If (Me.UserGetLabelDsc("Subject_Archive", label)) = False Then
-                label = XperiosLanguage.GetLanguageString("Archive", "Archive")
-            End If
-            Return label
-        End Get
-    End Property
 
-    Public ReadOnly Property Subject_Archive_Visible() As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Subject_Archive")
-                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysHidden
-                    Return False
-                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysVisible
-                    Return True
-                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
-                    Select Case Me.ViewMode
-                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.DisplayDetails
-                            Return True
-                        Case Else
-                            Return True
-                    End Select
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
     ''' <summary>
     ''' Same resolution order as Subject_SubjectLK: an exact SubsidyViewModel parent comes
@@ -561,222 +351,18 @@ Partial Public Class TuitionApplicantViewModel
         End Get
     End Property
 
-    <VSEditor("tblSubsidy", "SubsidyDsc", MaxLength:=50)>
-    Public ReadOnly Property Subsidy_SubsidyDsc() As System.String
-        Get
-            If Bootstrapper.IsDesignMode = True Then Return "(SubsidyDsc Value)"
-            Dim l As LKSubsidyViewModel = Subsidy_SubsidyLK
-            If l Is Nothing Then Return Nothing
 
-            Return l.SubsidyDsc
-        End Get
-    End Property
 
-    Public ReadOnly Property Subsidy_SubsidyDsc_Label() As String
-        Get
-            Dim label As String = ""
-            If (Me.UserGetLabelDsc("Subsidy_SubsidyDsc", label)) = False Then
-                label = XperiosLanguage.GetLanguageString("SubsidyDsc", "Subsidy")
-            End If
-            Return label
-        End Get
-    End Property
 
-    Public ReadOnly Property Subsidy_SubsidyDsc_Visible() As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Subsidy_SubsidyDsc")
-                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysHidden
-                    Return False
-                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysVisible
-                    Return True
-                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
-                    If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display Then
-                        If Subsidy_SubsidyDsc = "" Then Return False
-                    End If
-                    Return True
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
-    <VSEditor("tblSubsidy", "SubsidyFullDsc", MaxLength:=500)>
-    Public ReadOnly Property Subsidy_SubsidyFullDsc() As System.String
-        Get
-            If Bootstrapper.IsDesignMode = True Then Return "(SubsidyFullDsc Value)"
-            Dim l As LKSubsidyViewModel = Subsidy_SubsidyLK
-            If l Is Nothing Then Return Nothing
 
-            Return l.SubsidyFullDsc
-        End Get
-    End Property
 
-    Public ReadOnly Property Subsidy_SubsidyFullDsc_Label() As String
-        Get
-            Dim label As String = ""
-            If (Me.UserGetLabelDsc("Subsidy_SubsidyFullDsc", label)) = False Then
-                ' The fallback English text drops the "Dsc" suffix of the language key.
-                label = XperiosLanguage.GetLanguageString("SubsidyFullDsc", "Subsidy Full")
-            End If
-            Return label
-        End Get
-    End Property
 
-    Public ReadOnly Property Subsidy_SubsidyFullDsc_Visible() As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Subsidy_SubsidyFullDsc")
-                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysHidden
-                    Return False
-                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysVisible
-                    Return True
-                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
-                    If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display Then
-                        If Subsidy_SubsidyFullDsc = "" Then Return False
-                    End If
-                    Return True
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
-    <VSEditor("tblSubsidy", "SchoolID")>
-    Public ReadOnly Property Subsidy_SchoolID() As System.Guid
-        Get
-            If Bootstrapper.IsDesignMode = True Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Dim l As LKSubsidyViewModel = Subsidy_SubsidyLK
-            ' The return type is a non-nullable Guid, so Nothing becomes Guid.Empty. Callers
-            ' cannot tell a missing subsidy lookup apart from an empty SchoolID.
-            If l Is Nothing Then Return Nothing
 
-            Return l.SchoolID
-        End Get
-    End Property
 
-    Public ReadOnly Property Subsidy_SchoolID_Label() As String
-        Get
-            Dim label As String = ""
-            If (Me.UserGetLabelDsc("Subsidy_SchoolID", label)) = False Then
-                label = XperiosLanguage.GetLanguageString("SchoolID", "School ID")
-            End If
-            Return label
-        End Get
-    End Property
 
-    Public ReadOnly Property Subsidy_SchoolID_Visible() As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Subsidy_SchoolID")
-                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysHidden
-                    Return False
-                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysVisible
-                    Return True
-                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
-                    ' Both branches return True, so SchoolID shows in all view modes under
-                    ' UseDefault, including when it is Guid.Empty.
-                    Select Case Me.ViewMode
-                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.DisplayDetails
-                            Return True
-                        Case Else
-                            Return True
-                    End Select
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
-    ''' <summary>
-    ''' MaxLength 1 fits the single-character codes decoded in Subsidy_SubsidyType_Formatted.
-    ''' </summary>
-    <VSEditor("tblSubsidy", "SubsidyType", MaxLength:=1)>
-    Public ReadOnly Property Subsidy_SubsidyType() As System.String
-        Get
-            ' "P" is one of the two codes Subsidy_SubsidyType_Formatted decodes, so the
-            ' designer shows a decoded label.
-            If Bootstrapper.IsDesignMode = True Then Return "P"
-            Dim l As LKSubsidyViewModel = Subsidy_SubsidyLK
-            If l Is Nothing Then Return Nothing
 
-            Return l.SubsidyType
-        End Get
-    End Property
-
-    Public ReadOnly Property Subsidy_SubsidyType_Formatted() As String
-        Get
-            Dim formattedvalue As String = ""
-            ' A user-supplied formatted value takes precedence. The built-in decoding runs
-            ' only when UserGetFormattedValue returns False.
-            If (Me.UserGetFormattedValue("Subsidy_SubsidyType", formattedvalue)) = False Then
-                If Subsidy_SubsidyType Is Nothing Then
-                    formattedvalue = ""
-                Else
-                    ' The comparison is exact, so "P" gives "Percentage Subsidy" and "V" gives
-                    ' "Value Subsidy". Any other code, including lowercase, gives an empty
-                    ' string rather than the raw code.
-                    Select Case Subsidy_SubsidyType
-                        Case "P"
-                            formattedvalue = "Percentage Subsidy"
-                        Case "V"
-                            formattedvalue = "Value Subsidy"
-                        Case Else
-                            formattedvalue = ""
-                    End Select
-                End If
-            End If
-            Return formattedvalue
-        End Get
-    End Property
-
-    Public ReadOnly Property Subsidy_SubsidyType_Label() As String
-        Get
-            Dim label As String = ""
-            If (Me.UserGetLabelDsc("Subsidy_SubsidyType", label)) = False Then
-                label = XperiosLanguage.GetLanguageString("SubsidyType", "Subsidy Type")
-            End If
-            Return label
-        End Get
-    End Property
-
-    Public ReadOnly Property Subsidy_SubsidyType_Visible() As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Subsidy_SubsidyType")
-                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysHidden
-                    Return False
-                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysVisible
-                    Return True
-                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
-                    If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display Then
-                        ' An unresolved subsidy or an empty type code hides the field in
-                        ' Display mode, because Nothing equals "" here.
-                        If Subsidy_SubsidyType = "" Then Return False
-                    End If
-                    Return True
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
-
-    ''' <summary>
-    ''' The override key "Subject_SubjectDsc"-style naming is extended here with a suffix,
-    ''' giving a separate user-code visibility switch. Its default is visible in every view mode
-    ''' regardless of the actual subsidy type.
-    ''' </summary>
-    Public ReadOnly Property Subsidy_SubsidyType_PercentageSubsidy_Visible() As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Subsidy_SubsidyType_PercentageSubsidy")
-                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysHidden
-                    Return False
-                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysVisible
-                    Return True
-                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
-                    ' No check of Subsidy_SubsidyType is made, so this stays True under
-                    ' UseDefault even for "V" subsidies or when no subsidy is set.
-                    Return True
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
 End Class

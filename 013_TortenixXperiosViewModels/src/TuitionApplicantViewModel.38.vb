@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public Class TuitionApplicantViewModel
-    Inherits PupilActivityViewModel
     
     ''' <summary>
     ''' Each field follows the same pattern: a value read through the teacher lookup, a caption, and

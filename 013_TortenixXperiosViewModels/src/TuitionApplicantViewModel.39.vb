@@ -5,7 +5,6 @@ Imports System.IO
 Imports System.Net.Mail
 
 Partial Public Class TuitionApplicantViewModel
-    Inherits PupilActivityViewModel
 
 #Region "Dynamic View code "
 

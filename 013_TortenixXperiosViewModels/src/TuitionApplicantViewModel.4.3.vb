@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class TuitionApplicantViewModel
-	Inherits PupilActivityViewModel
 	'*****************************************************************************************************
 	'* 19022023 Designer-Specific Code
 	'*

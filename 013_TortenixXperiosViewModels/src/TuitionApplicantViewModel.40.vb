@@ -1,6 +1,5 @@
 Imports Tortenix.Xperios.Core
 Partial Public Class TuitionApplicantViewModel
-    Inherits PupilActivityViewModel
 
 #Region "Progressed From Lesson Properties"
 

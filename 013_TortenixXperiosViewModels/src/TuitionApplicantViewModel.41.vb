@@ -1,5 +1,4 @@
 Partial Public Class TuitionApplicantViewModel
-    Inherits Tortenix.Xperios.ViewModels.PupilActivityViewModel
 
 #Region "Controls"
 

@@ -9,7 +9,6 @@ Imports System.Net.NetworkInformation
 Imports Microsoft.SqlServer.Management.SqlParser.SqlCodeDom
 
 Partial Public Class TuitionApplicantViewModel
-    Inherits PupilActivityViewModel
 
 #Region "Fields and Properties"
 

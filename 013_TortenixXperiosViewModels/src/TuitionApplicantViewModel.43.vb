@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class TuitionApplicantViewModel
-    Inherits PupilActivityViewModel
 
     ''' <summary>
     ''' Check to see if the Label for this field should be visible.

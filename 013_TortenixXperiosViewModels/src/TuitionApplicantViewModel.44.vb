@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class TuitionApplicantViewModel
-    Inherits PupilActivityViewModel
 
 
 #Region "Previous Applicaiton References"

@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports System.Runtime.CompilerServices
 
 Partial Public Class TuitionApplicantViewModel
-    Inherits PupilActivityViewModel
 
 #Region "Transferred From TuitionApplicantLK"
     ''' <summary>

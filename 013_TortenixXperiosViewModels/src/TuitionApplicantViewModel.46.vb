@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.Core.TortenixCoreEnums
 Imports System.Threading
 
 Partial Public Class TuitionApplicantViewModel
-    Inherits PupilActivityViewModel
 
 #Region "Public Properties - Database Fields - TransferedFrom_TuitionApplicantLK "
 

@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Core.CoreUtils
 
 
 Partial Public Class TuitionApplicantViewModel
-    Inherits PupilActivityViewModel
 
 #Region " Transfered From Properties "
 

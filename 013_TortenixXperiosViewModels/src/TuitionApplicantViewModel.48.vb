@@ -7,8 +7,7 @@ Imports Tortenix.Xperios.Models
 ''' View model for a pupil's tuition application. It adds hire, remission evidence, transfer,
 ''' funding and combined charge totals to the pupil activity.
 ''' </summary>
-Public Class TuitionApplicantViewModel
-    Inherits PupilActivityViewModel
+Public Partial Class TuitionApplicantViewModel
 
 #Region "Visibility properties"
     Public Overrides ReadOnly Property InvoiceFrequency_Visible As Boolean

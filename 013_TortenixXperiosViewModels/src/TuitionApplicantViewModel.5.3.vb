@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class TuitionApplicantViewModel
-    Inherits PupilActivityViewModel
 
     Public Overrides Property LeaveRequestNotificationDate_IsChecked As Boolean
         Get

@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class TuitionApplicantViewModel
-    Inherits PupilActivityViewModel
 
     ''' <summary>
     ''' Every field below follows one pattern: a value property plus _Label, _ToolTip and

@@ -3,40 +3,12 @@ Imports Tortenix.Xperios.Client.WebAPI.Libraries.TaskFramework
 Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.ViewModels.Tasks
 
-Public Class TuitionApplicantViewModel
-    Inherits PupilActivityViewModel
+Public Partial Class TuitionApplicantViewModel
 
 #Region "IPupilActivityViewModel"
 
 #Region "Hire Properties"
-    ''' <summary>
-    ''' Getter tolerates a missing TuitionApplicant, but the setter writes straight through it, so
-    ''' TuitionApplicant must be set before assigning.
-    ''' </summary>
-    Public Overrides Property HireID As Guid?
-        Get
-            Return TuitionApplicant?.HireID
-        End Get
-        Set(value As Guid?)
-            TuitionApplicant.HireID = value
-            FieldName = NameOf(HireID)
-            OnPropertyChanged()
-        End Set
-    End Property
 
-    Public Overrides Property HireViewModel As HireViewModel
-        Get
-            Return _HireViewModel
-        End Get
-        Set(value As HireViewModel)
-            ' Hire values are cleared before the field is set to Nothing, so dependent values
-            ' never outlive the hire.
-            If value Is Nothing Then
-                ClearHireValues()
-            End If
-            SetProperty(_HireViewModel, value)
-        End Set
-    End Property
 
     Public Async Function LoadHireViewModelAsync() As Task(Of ServerReplyContext)
         ' Runs only when a hire is linked and the collection has not been built yet; later calls
@@ -130,7 +102,6 @@ Public Class TuitionApplicantViewModel
     End Function
 
 
-    Private Property RemissionEvidenceViewModelCollection As RemissionEvidenceViewModelCollection
 
 
     ''' <summary>
@@ -180,26 +151,6 @@ Public Class TuitionApplicantViewModel
         Return remissionEvidenceReplyContext
     End Function
 
-    Overrides Async Function LoadPupilDiaryAsync() As Task(Of ServerReplyContext)
-
-        ' The loaded flag is set only on success, so a failed read is retried on the next call.
-        ' Nothing is read while the parent has no diary collection.
-        If Not Me.IsPupilDiaryLoaded AndAlso Me.ParentCollection.DiaryViewModelCollection IsNot Nothing Then
-
-            ' Then all entries for this tutition applicant
-            Dim diaryReplyContext = Await Me.ParentCollection.DiaryViewModelCollection.GetDiaryByPupilActivityIDLookupAsync(Me.TuitionApplicant, Nothing)
-
-            If diaryReplyContext.Success Then
-                Me.IsPupilDiaryLoaded = True
-                RaisePropertyChanged(NameOf(PupilDiaryViewModels))
-            Else
-                DisplayErrorMessage("Read Diary", diaryReplyContext.ErrorContext, True, Nothing)
-            End If
-            Return diaryReplyContext
-        End If
-
-        Return New ServerReplyContext()
-    End Function
 
     Overrides Async Function LoadActivityPlanDiaryAsync(activityPlanYearLookup As ActivityPlanYearLookupModel) As Task(Of ServerReplyContext)
 

@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Shared.DataProxy
 Imports Tortenix.Core.ViewModels
 
 Partial Public Class TuitionApplicantViewModel
-    Inherits PupilActivityViewModel
 
 #Region "Overridden properties"
 
@@ -260,21 +259,7 @@ Partial Public Class TuitionApplicantViewModel
         End Get
     End Property
 
-    Public ReadOnly Property PupilRecordState As String
-        Get
-            Return XperiosLanguage.GetLanguageString("PupilRecordState", "(This Pupil does not have a Record)")
-        End Get
-    End Property
 
-    Public ReadOnly Property ShowTransferToButton As Boolean
-        Get
-            ' Transfers are offered for every category except instrument hire, examinations and
-            ' events.
-            Return ServiceTypeCategory <> ServiceTypeModel.ServiceTypeCategoryEnum.InstrumentHire AndAlso
-                   ServiceTypeCategory <> ServiceTypeModel.ServiceTypeCategoryEnum.Examination AndAlso
-                   Not ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Event
-        End Get
-    End Property
 
 #End Region
 
@@ -283,21 +268,8 @@ Partial Public Class TuitionApplicantViewModel
     Private m_NewStartDate As Date
     Private m_StartDateFrom As Date
     Private m_StartDateTo As Date
-    Public Property RemissionEvidenceViewModelCollection As RemissionEvidenceViewModelCollection
 #End Region
 
-    Public Property CalculateAnyAssociatedHire As Boolean
-        Get
-            Return m_CalculateAnyAssociatedHire
-        End Get
-        Set(value As Boolean)
-            ' PropertyChanged is raised only when ChangePropertyValue reports a change, so
-            ' assigning the same value raises nothing.
-            If ChangePropertyValue(m_CalculateAnyAssociatedHire, value) Then
-                RaisePropertyChanged("CalculateAnyAssociatedHire")
-            End If
-        End Set
-    End Property
 
     Public Property NewStartDate As Date
         Get
@@ -332,117 +304,19 @@ Partial Public Class TuitionApplicantViewModel
         End Set
     End Property
 
-    Public ReadOnly Property ShowTermlyInstallments As Boolean
-        Get
-            ' "B" turns on both termly and monthly instalments. "T" turns on only termly, "M" only
-            ' monthly, and any other value neither.
-            Return XperiosViewModel.CurrentConfiguration.InstallmentOption = "T" OrElse
-                   XperiosViewModel.CurrentConfiguration.InstallmentOption = "B"
-        End Get
-    End Property
-
-    Public ReadOnly Property ShowMonthlyInstallments As Boolean
-        Get
-            Return XperiosViewModel.CurrentConfiguration.InstallmentOption = "M" OrElse
-                   XperiosViewModel.CurrentConfiguration.InstallmentOption = "B"
-        End Get
-    End Property
-
-    Public ReadOnly Property CombinedGoodsValue As Double
-        Get
-            ' Tuition and linked hire amounts are added only when the hire row is found. For
-            ' example, goods 120 plus hire goods 30 gives 150.
-            Return CDbl(If(HireViewModel Is Nothing, GoodsValue, GoodsValue + HireViewModel.GoodsValue))
-        End Get
-    End Property
-
-    Public ReadOnly Property CombinedGoodsValue_Formatted As String
-        Get
-            ' The "c" format uses the current culture's currency symbol and decimals.
-            Return String.Format("{0:c}", CombinedGoodsValue)
-        End Get
-    End Property
-
-    Public ReadOnly Property CombinedVATValue As Double
-        Get
-            Return CDbl(If(HireViewModel Is Nothing, VATValue, VATValue + HireViewModel.VATValue))
-        End Get
-    End Property
-
-    Public ReadOnly Property CombinedVATValue_Formatted As String
-        Get
-            Return String.Format("{0:c}", CombinedVATValue)
-        End Get
-    End Property
-
-    Public ReadOnly Property CombinedNettValue As Double
-        Get
-            ' Nett here is goods plus VAT. For example, combined goods 150 plus combined VAT 30
-            ' gives 180.
-            Return CombinedGoodsValue + CombinedVATValue
-        End Get
-    End Property
-
-    Public ReadOnly Property CombinedNettValue_Formatted As String
-        Get
-            Return String.Format("{0:c}", CombinedNettValue)
-        End Get
-    End Property
-
-    Public ReadOnly Property Combined_Visible As Boolean
-        Get
-            ' This depends only on HireID. When the hire row is not loaded, the combined figures
-            ' equal the tuition figures alone.
-            Return HireID.HasValue
-        End Get
-    End Property
-
-    Public ReadOnly Property EvidenceExists As Boolean
-        Get
-            ' Only the filtered list is counted, so evidence that the current filter hides counts
-            ' as absent.
-            Return Not RemissionEvidenceViewModelCollection Is Nothing AndAlso
-                   RemissionEvidenceViewModelCollection.VmFilteredList.Count > 0
-        End Get
-    End Property
-
-    Public Property HireViewModelCollection As HireViewModelCollection
-        Get
-            Return m_HireViewModelCollection
-        End Get
-
-        Set(value As HireViewModelCollection)
-            If ChangePropertyValue(m_HireViewModelCollection, value) Then
-                RaisePropertyChanged("HireViewModelCollection")
-            End If
-        End Set
-    End Property
 
 
-    Public ReadOnly Property HireViewModel As HireViewModel
-        Get
-            ' Returns Nothing when the hire collection is missing or empty or HireID is unset.
-            ' Otherwise it returns the first hire whose ActivityID equals HireID, which can still
-            ' be Nothing.
-            If Not HireViewModelCollection Is Nothing AndAlso
-               HireViewModelCollection.VmList.Count > 0 AndAlso
-               HireID.HasValue Then
 
-                Return HireViewModelCollection.VmList.Where(
-                    Function(x)
-                        Return x.ActivityID = HireID
-                    End Function).FirstOrDefault()
-            Else
-                Return Nothing
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property ShowHire As Boolean
-        Get
-            Return HireID.HasValue
-        End Get
-    End Property
+
+
+
+
+
+
+
+
+
 
     Public Overrides ReadOnly Property StatusIconColor As TortenixCoreEnums.StandardColoursEnum
         Get
@@ -559,51 +433,7 @@ Partial Public Class TuitionApplicantViewModel
     End Property
 
 #Region "  Objects "
-    ' Transfered To
-    Public ReadOnly Property TransferedTo As Guid?
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Else
-                ' Read through the lookup model by field name. The result is Nothing when
-                ' LKTuitionApplicantViewModel is not set.
-                Return LKTuitionApplicantViewModel?.GetValue(Of Guid?)("TransferedTo")
-            End If
-        End Get
-    End Property
 
-    Public ReadOnly Property TransferedToTuitionApplicantViewModel As TuitionApplicantViewModel
-        Get
-            ' The flag is set before the search, so the collection is scanned at most once per
-            ' instance. Rows added to ParentCollection later are not found while the flag stays
-            ' True.
-            If Not LookedForTransferedTo Then
-                LookedForTransferedTo = True
-                ' Only direct tuition service items count here. StatusIcon tests
-                ' IsTuitionApplicantType, so the two checks can disagree on which rows qualify.
-                m_TransferedToTuitionApplicantViewModel = CType(ParentCollection.VmList.Where(
-                    Function(x) x.IsDirectTuitionServiceType AndAlso
-                                (x.ItemModelBase Is Nothing OrElse Not x.ItemModelBase.IsDeleted()) AndAlso
-                                CType(x, TuitionApplicantViewModel).TransferedFrom.HasValue AndAlso
-                                CType(x, TuitionApplicantViewModel).TransferedFrom = ActivityID).FirstOrDefault(), TuitionApplicantViewModel)
-
-                If m_TransferedToTuitionApplicantViewModel Is Nothing Then
-                    If Not (ParentCollection.FilterBy = FilterByEnum.FilterByDebtor OrElse
-                            ParentCollection.FilterBy = FilterByEnum.FilterByPupil) Then
-
-                        Task.Run(Async Function()
-                                 End Function)
-                    End If
-                Else
-                    ' Change is raised only when a match was found, so bound views refresh after
-                    ' the first lazy lookup.
-                    RaisePropertyChanged("TransferedToTuitionApplicantViewModel")
-                End If
-
-            End If
-            Return m_TransferedToTuitionApplicantViewModel
-        End Get
-    End Property
 
     Private m_TransferedFromTuitionApplicantViewModel As TuitionApplicantViewModel
 
@@ -639,17 +469,7 @@ Partial Public Class TuitionApplicantViewModel
         End Get
     End Property
 
-    Public ReadOnly Property TransferToLabel As String
-        Get
-            Return "Transfered To"
-        End Get
-    End Property
 
-    Public ReadOnly Property TransferFromLabel As String
-        Get
-            Return "Transfered From"
-        End Get
-    End Property
 
 #End Region
 

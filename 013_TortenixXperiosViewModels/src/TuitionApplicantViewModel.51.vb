@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 Partial Public Class TuitionApplicantViewModel
-    Inherits PupilActivityViewModel
 
 #Region "Methods"
 
@@ -19,11 +18,6 @@ Partial Public Class TuitionApplicantViewModel
         Return serverReply
     End Function
 
-    Public Overrides Async Function GetItemAsync(ByVal NId As Integer) As Task(Of ServerReplyContext)
-        Dim serverReply As ServerReplyContext
-        serverReply = Await GetItemAsync(TuitionApplicant, NId)  ' Load the item from the database
-        Return serverReply
-    End Function
 
     Protected Overrides Async Function GetItemModelAsync(NId As Integer, DependantsMask As Integer) As Task(Of ServerReplyContext)
 

@@ -8,7 +8,6 @@ Imports Zendevio.Models
 Imports Zendevio.ViewModels
 
 Partial Public Class TuitionApplicantViewModel
-    Inherits PupilActivityViewModel
 
 
     ''' <summary>
@@ -106,60 +105,7 @@ Partial Public Class TuitionApplicantViewModel
     End Sub
 
 
-    ''' <summary>
-    ''' Client Side Code to process changes before any update is made
-    ''' </summary>
-    ''' <returns></returns>
-    Public Overrides Async Function BeforeUpdateProcessUserCodeAsync() As Threading.Tasks.Task(Of ServerReplyContext)
-        Return Nothing
-    End Function
 
-    ''' <summary>
-    ''' Filter the lookup list so that only rates appropriate for the activity or plan are available.
-    ''' </summary>
-    ''' <returns></returns>
-    Public Overrides Function FilterLookup(Of T)(LKName As String, LKList As List(Of T)) As List(Of T)
-        Select Case LKName
-            Case NameOf(m_TuitionApplicantViewModel.ActivityRate)
-                ' A rate passes when it is in the same ActivityPlanYear and at least one of its
-                ' three service-type flags equals the applicant's flag. Items that are not
-                ' ILKActivityRateViewModel give Nothing in the comparison and are dropped.
-                Return LKList.Where(Function(x) TryCast(x, ILKActivityRateViewModel)?.ActivityPlanYear = ActivityPlanYear AndAlso
-                                    (TryCast(x, ILKActivityRateViewModel)?.IsSchoolDirectTuitionServiceType = IsSchoolDirectTuitionServiceType OrElse
-                                    TryCast(x, ILKActivityRateViewModel)?.IsHomeDirectTuitionServiceType = IsHomeDirectTuitionServiceType OrElse
-                                   TryCast(x, ILKActivityRateViewModel)?.IsCentreDirectTuitionServiceType = IsCentreDirectTuitionServiceType)).ToList
-            Case NameOf(m_TuitionApplicantViewModel.Remission)
-                If IsCentreDirectTuitionServiceType Then
-                    ' Centre remissions are judged by IsCentreRemission, given whether an invoice
-                    ' already uses a centre remission and the centre remissions for this
-                    ' ActivityID. They must also share the applicant's AcademicYear and Fund.
-                    Return LKList.Where(Function(x) TryCast(x, ILKRemissionViewModel)?.IsCentreRemission(HasInvoiceUsingCentreRemission, LKCentreRemission.Where(Function(y) y.ActivityApplicationID = ActivityID)) = True AndAlso
-                                                    TryCast(x, ILKRemissionViewModel)?.AcademicYear = AcademicYear AndAlso
-                                                    TryCast(x, ILKRemissionViewModel)?.Fund = Fund).ToList
-                ElseIf IsSchoolDirectTuitionServiceType Then
-                    Return LKList.Where(Function(x) TryCast(x, ILKRemissionViewModel)?.IsSchoolRemission = True AndAlso
-                                                    TryCast(x, ILKRemissionViewModel)?.AcademicYear = AcademicYear AndAlso
-                                                    TryCast(x, ILKRemissionViewModel)?.Fund = Fund).ToList
-                ElseIf IsHomeDirectTuitionServiceType Then
-                    Return LKList.Where(Function(x) TryCast(x, ILKRemissionViewModel)?.IsHomeRemission = True AndAlso
-                                                    TryCast(x, ILKRemissionViewModel)?.AcademicYear = AcademicYear AndAlso
-                                                    TryCast(x, ILKRemissionViewModel)?.Fund = Fund).ToList
-                End If
-                ' When no service type matches, the result is Nothing rather than an empty list,
-                ' and the base filter is not consulted.
-                Return Nothing
-            Case NameOf(m_TuitionApplicantViewModel.Subsidy)
-                ' Only school direct tuition has subsidies, so every other service type gets
-                ' Nothing.
-                If IsSchoolDirectTuitionServiceType Then
-                    Return LKList.Where(Function(x) TryCast(x, ILKSubsidyViewModel)?.AcademicYear = AcademicYear AndAlso
-                                                    TryCast(x, ILKSubsidyViewModel)?.Fund = Fund).ToList
-                End If
-                Return Nothing
-            Case Else
-                Return MyBase.FilterLookup(LKName, LKList)
-        End Select
-    End Function
 
 
     Private Async Function LoadSchoolDetailsAsync() As Task
@@ -374,61 +320,7 @@ Partial Public Class TuitionApplicantViewModel
     End Function
 
 
-    Public Async Function InitialiseHireCollectionAsync() As Task
-        If HireCollection_ActivityPlanN_Hires_List.Count > 0 Then
-            For Each LKTAViewModel In HireCollection_ActivityPlanN_Hires_List
-                If LKTAViewModel.TransferedFrom() IsNot Nothing Then
-                    'get the transferred from TA record
-                    Dim LKTARecord As LKTuitionApplicantModel = LKTAModels.
-                        FirstOrDefault(Function(x) ObjectState.Deleted <> x.ObjectState AndAlso x.ActivityID = LKTAViewModel.TransferedFrom)
 
-                    'if it doesn't exist we need to locate the information from the API
-                    If LKTARecord Is Nothing AndAlso IsTransferRequest Then
-                        ' The timeout is 1000 * 60 milliseconds, which is 60 seconds.
-                        Const RequestTimeout As Integer = 1000 * 60
-
-                        Dim httpRestClientParameters As New HttpRestClientParameters("RetrieveTuitionApplicants", RequestTimeout)
-                        LKTARecord = httpRestClientParameters.TryPostCallToWCF(Of TuitionApplicantLoadRequest, TuitionApplicantLoadReply)(
-                            New TuitionApplicantLoadRequest(
-                                SchemaCentreDBName,
-                                Nothing, Nothing, Nothing, Nothing, Nothing, Nothing,
-                                LKTAViewModel.TransferedFrom(), Nothing, Hire_ActivityPlan_ActivityPlanGuid)).TuitionApplicantModelList(0)
-                    End If
-
-                    If LKTARecord Is Nothing Then
-                        Trace.WriteLine("Failed to locate the transfer from record. Investigation is required.")
-                        ' Throwing stops the loop, so any later hires in the collection are not
-                        ' loaded.
-                        Throw New ArgumentException("Failed to locate the transfer from record. Investigation Required")
-                    End If
-
-                    Await LoadLKRecordAsync(LKTARecord, LKTAViewModel)
-                End If
-            Next
-        End If
-    End Function
-
-    Public Async Function LoadTuitionApplicantAsync() As Task(Of ServerReplyContext)
-
-        'load the pupil's diary
-        Dim LoadResponse = Await LoadTuitionApplicantModelAsync()
-        If LoadResponse.ServerReplyMessage <> ServerReplyMessage.Class_ActionSuccessful Then Return LoadResponse
-
-
-        ' School details need the model loaded first, because they read the venue and school
-        ' lookups.
-        Await LoadSchoolDetailsAsync()
-
-        ' now add the hire amount to the cost
-        Dim QChargeHireComp = HireCollection_ActivityPlanN_Cost_List.FirstOrDefault(Function(x) x.AccountID = Fund_InvoiceJournalSetup_ChargeHireCompBi)
-        ' Hire cost is added only when the cost list has an entry for the fund's hire charge
-        ' account. For example, an ActivityCost of 120 with a HireApplicationCost of 30 becomes
-        ' 150.
-        If QChargeHireComp IsNot Nothing Then
-            ActivityCost += HireApplicationCost
-        End If
-        Return New ServerReplyContext(ServerReplyMessage.Class_ActionSuccessful)
-    End Function
 
     Private Sub PupilViewModelPropertyChanged(sender As Object, e As System.ComponentModel.PropertyChangedEventArgs)
         Select Case e.PropertyName

@@ -8,7 +8,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.ClientServices
 Partial Public Class TuitionApplicantViewModel
-    Inherits PupilActivityViewModel
 
     ''' <summary>
     ''' VB's And does not short-circuit, so every comparison runs. ActivityPlanYearViewModel and

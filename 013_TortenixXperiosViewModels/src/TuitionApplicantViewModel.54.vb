@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class TuitionApplicantViewModel
-    Inherits Tortenix.Xperios.ViewModels.PupilActivityViewModel
 
     Private m_Term1InvoiceLineID_DLInvoiceLineLK As LKDLInvoiceLineViewModel
     Private m_HireID_HireLK As LKHireViewModel

@@ -5,7 +5,6 @@ Imports Tortenix.Core.ViewModels
 Imports Tortenix.Core.DataEnums
 
 Partial Public Class TuitionApplicantViewModel
-    Inherits PupilActivityViewModel
 
     Public Overrides Async Function UpdateCollectionListAsync() As Task(Of ServerReplyContext)
 

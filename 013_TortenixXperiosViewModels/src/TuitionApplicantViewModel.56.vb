@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Core.ViewModels
 
 Partial Public Class TuitionApplicantViewModel
-    Inherits PupilActivityViewModel
     ''' <summary>
     ''' Sets up the pupil's activity plan year from StartDate, diarises it, then recounts the booked
     ''' sessions for the chosen term.

@@ -5,7 +5,6 @@ Imports Tortenix.Core.ViewModels
 ''' Description of TuitionApplicant ViewModel.
 ''' </summary>
 Partial Public Class TuitionApplicantViewModel
-    Inherits PupilActivityViewModel
 
     ''' <summary>
     ''' Re-diarises this pupil's activity from a week before the plan's end date. Returns the first

@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Shared.DataProxy
 Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class TuitionApplicantViewModel
-  Inherits PupilActivityViewModel
 
   Public Overrides Async Function ReviseDateToTermAsync() As Task(Of ServerReplyContext)
     Await Me.ParentCollection.ActivityPlanViewModelCollection.LoadLookupsAsync
@@ -189,7 +188,6 @@ Partial Public Class TuitionApplicantViewModel
 
 End Class
 Partial Public Class TuitionApplicantViewModel
-  Inherits PupilActivityViewModel
 
   Public Overrides Async Function CalculateStartFinishDateFromTermAsync() As Task(Of ServerReplyContext)
     ' Cleared first so the window stays empty for pupils not in the activity or when a load
@@ -234,7 +232,6 @@ Partial Public Class TuitionApplicantViewModel
 
 End Class
 Partial Public Class TuitionApplicantViewModel
-  Inherits PupilActivityViewModel
 
   Public Overrides Async Function InitialiseHireAsync() As Task(Of ServerReplyContext)
     If Me.HireID Is Nothing Then Return New ServerReplyContext

@@ -2,230 +2,23 @@ Imports Tortenix.Xperios.Client
 Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 Partial Public Class TuitionApplicantViewModel
-    Inherits PupilActivityViewModel
 
-    ''' <summary>
-    ''' Read-only display members for fields of the linked first-term invoice line, the gender and
-    ''' the hire. Each *_Visible property follows one rule. An explicit Hide or Show from
-    ''' UserCodeCheckVisibility wins. Any enum value other than Hide, Show or Notspecified hides the
-    ''' field. Notspecified falls back to a per-field default. The SourceType_* flags below have no
-    ''' value check, so they show whenever nothing is specified.
-    ''' </summary>
-    Public ReadOnly Property Term1InvoiceLineID_SourceType_DeliveryCharge_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Term1InvoiceLineID_SourceType_DeliveryCharge")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified : Return True
-                ' Reached only for an enum value outside the three handled cases; the field stays
-                ' hidden.
-                Case Else : Return False
-            End Select
-        End Get
-    End Property
 
-    Public ReadOnly Property Term1InvoiceLineID_SourceType_GroupMembership_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Term1InvoiceLineID_SourceType_GroupMembership")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified : Return True
-                Case Else : Return False
-            End Select
-        End Get
-    End Property
 
-    Public ReadOnly Property Term1InvoiceLineID_SourceType_ExamCertificateCost_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Term1InvoiceLineID_SourceType_ExamCertificateCost")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified : Return True
-                Case Else : Return False
-            End Select
-        End Get
-    End Property
 
-    Public ReadOnly Property Term1InvoiceLineID_SourceType_ResourcePurchase_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Term1InvoiceLineID_SourceType_ResourcePurchase")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified : Return True
-                Case Else : Return False
-            End Select
-        End Get
-    End Property
 
-    Public ReadOnly Property Term1InvoiceLineID_SourceType_HireCharge_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Term1InvoiceLineID_SourceType_HireCharge")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified : Return True
-                Case Else : Return False
-            End Select
-        End Get
-    End Property
 
-    Public ReadOnly Property Term1InvoiceLineID_SourceType_SchoolContract_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Term1InvoiceLineID_SourceType_SchoolContract")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified : Return True
-                Case Else : Return False
-            End Select
-        End Get
-    End Property
 
-    Public ReadOnly Property Term1InvoiceLineID_SourceType_TuitionSubsidy_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Term1InvoiceLineID_SourceType_TuitionSubsidy")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified : Return True
-                Case Else : Return False
-            End Select
-        End Get
-    End Property
 
-    Public ReadOnly Property Term1InvoiceLineID_SourceType_HireSubsidy_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Term1InvoiceLineID_SourceType_HireSubsidy")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified : Return True
-                Case Else : Return False
-            End Select
-        End Get
-    End Property
 
-    <VSEditor("tblDLInvoiceLine", "SourceID")>
-    Public ReadOnly Property Term1InvoiceLineID_SourceID() As System.Nullable(Of System.Guid)
-        Get
-            ' The design-mode branch returns before Term1InvoiceLineID_DLInvoiceLineLK is read, so
-            ' the designer can render without a loaded invoice line. The same guard appears on
-            ' every value property in this class.
-            If Bootstrapper.IsDesignMode Then
-                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            End If
-            ' The null-conditional access means a missing invoice line yields Nothing rather than
-            ' throwing.
-            Return Term1InvoiceLineID_DLInvoiceLineLK?.SourceID
-        End Get
-    End Property
 
-    Public ReadOnly Property Term1InvoiceLineID_SourceID_Label As String
-        Get
-            Dim dsc As String = ""
-            ' The user override is keyed by the full property prefix
-            ' ("Term1InvoiceLineID_SourceID"). The language lookup uses only the bare column name,
-            ' so every property named SourceID shares one translation. "Source ID" is used when no
-            ' translation exists.
-            If Not UserGetLabelDsc("Term1InvoiceLineID_SourceID", dsc) Then dsc = XperiosLanguage.GetLanguageString("SourceID", "Source ID")
-            Return dsc
-        End Get
-    End Property
 
-    Public ReadOnly Property Term1InvoiceLineID_SourceID_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Term1InvoiceLineID_SourceID")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                ' With no user setting, visibility depends on ViewMode. Only
-                ' PrimaryKeyState.Undefined hides an empty value; every other mode shows the field
-                ' even when it is empty.
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    Select Case ViewMode
-                        Case PrimaryKeyState.Undefined
-                            ' An absent invoice line and an invoice line with no SourceID both
-                            ' give Nothing here, so both hide the field in Undefined mode.
-                            If Me.Term1InvoiceLineID_SourceID Is Nothing Then
-                                Return False
-                            End If
-                            Return True
-                        Case Else : Return True
-                    End Select
-                ' An enum value outside Hide, Show and Notspecified hides the field.
-                Case Else : Return False
-            End Select
-        End Get
-    End Property
 
-    <VSEditor("tblDLInvoiceLine", "ActivityRate")>
-    Public ReadOnly Property Term1InvoiceLineID_ActivityRate() As System.Nullable(Of System.Guid)
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            End If
-            Return Term1InvoiceLineID_DLInvoiceLineLK?.ActivityRate
-        End Get
-    End Property
 
-    Public ReadOnly Property Term1InvoiceLineID_ActivityRate_Label As String
-        Get
-            Dim dsc As String = ""
-            If Not UserGetLabelDsc("Term1InvoiceLineID_ActivityRate", dsc) Then dsc = XperiosLanguage.GetLanguageString("ActivityRate", "Activity Rate")
-            Return dsc
-        End Get
-    End Property
 
-    Public ReadOnly Property Term1InvoiceLineID_ActivityRate_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Term1InvoiceLineID_ActivityRate")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    Select Case ViewMode
-                        Case PrimaryKeyState.Undefined
-                            If Me.Term1InvoiceLineID_ActivityRate Is Nothing Then
-                                Return False
-                            End If
-                            Return True
-                        Case Else : Return True
-                    End Select
-                Case Else : Return False
-            End Select
-        End Get
-    End Property
 
-    <VSEditor("tblDLInvoiceLine", "PupilID")>
-    Public ReadOnly Property Term1InvoiceLineID_PupilID() As System.Nullable(Of System.Guid)
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            End If
-            Return Term1InvoiceLineID_DLInvoiceLineLK?.PupilID
-        End Get
-    End Property
 
-    Public ReadOnly Property Term1InvoiceLineID_PupilID_Label As String
-        Get
-            Dim dsc As String = ""
-            If Not UserGetLabelDsc("Term1InvoiceLineID_PupilID", dsc) Then dsc = XperiosLanguage.GetLanguageString("PupilID", "Pupil ID")
-            Return dsc
-        End Get
-    End Property
 
-    Public ReadOnly Property Term1InvoiceLineID_PupilID_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Term1InvoiceLineID_PupilID")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    Select Case ViewMode
-                        Case PrimaryKeyState.Undefined
-                            If Me.Term1InvoiceLineID_PupilID Is Nothing Then
-                                Return False
-                            End If
-                            Return True
-                        Case Else : Return True
-                    End Select
-                Case Else : Return False
-            End Select
-        End Get
-    End Property
 
     <VSEditor("tblDLInvoiceLine", "PaidValue")>
     Public ReadOnly Property Term1InvoiceLineID_PaidValue() As System.Decimal
@@ -281,183 +74,19 @@ Partial Public Class TuitionApplicantViewModel
         End Get
     End Property
 
-    <VSEditor("tblDLInvoiceLine", "Reference", MaxLength:=100)>
-    Public ReadOnly Property Term1InvoiceLineID_Reference() As System.String
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return "(Reference Value)"
-            End If
-            ' The value is Nothing when there is no invoice line.
-            Return Term1InvoiceLineID_DLInvoiceLineLK?.Reference
-        End Get
-    End Property
 
-    Public ReadOnly Property Term1InvoiceLineID_Reference_Label As String
-        Get
-            Dim dsc As String = ""
-            If Not UserGetLabelDsc("Term1InvoiceLineID_Reference", dsc) Then dsc = XperiosLanguage.GetLanguageString("Reference", "Reference")
-            Return dsc
-        End Get
-    End Property
 
-    Public ReadOnly Property Term1InvoiceLineID_Reference_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Term1InvoiceLineID_Reference")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    Select Case ViewMode
-                        Case PrimaryKeyState.Undefined
-                            ' VB string "=" treats Nothing as equal to "". A missing invoice line,
-                            ' a Nothing Reference and an empty Reference all hide the field here.
-                            If Me.Term1InvoiceLineID_Reference = "" Then
-                                Return False
-                            End If
-                            Return True
-                        Case Else : Return True
-                    End Select
-                Case Else : Return False
-            End Select
-        End Get
-    End Property
 
-    <VSEditor("tblGender", "GenderDsc", MaxLength:=30)>
-    Public ReadOnly Property Gender_GenderDsc() As System.String
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return "(GenderDsc Value)"
-            End If
-            ' The value is Nothing when Gender_GenderLK is not loaded.
-            Return Gender_GenderLK?.GenderDsc
-        End Get
-    End Property
 
-    Public ReadOnly Property Gender_GenderDsc_Label As String
-        Get
-            Dim dsc As String = ""
-            If Not UserGetLabelDsc("Gender_GenderDsc", dsc) Then dsc = XperiosLanguage.GetLanguageString("GenderDsc", "Gender")
-            Return dsc
-        End Get
-    End Property
 
-    Public ReadOnly Property Gender_GenderDsc_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Gender_GenderDsc")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    Select Case ViewMode
-                        Case PrimaryKeyState.Undefined
-                            ' Nothing and "" compare equal under VB string "=", so a missing
-                            ' gender record hides this field too.
-                            If Me.Gender_GenderDsc = "" Then
-                                Return False
-                            End If
-                            Return True
-                        Case Else : Return True
-                    End Select
-                Case Else : Return False
-            End Select
-        End Get
-    End Property
 
-    <VSEditor("tblGender", "SelfIdentify")>
-    Public ReadOnly Property Gender_SelfIdentify() As System.Boolean
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return False
-            End If
-            ' A missing gender record reads as False, which cannot be told apart from a stored
-            ' False.
-            Return If(Gender_GenderLK?.SelfIdentify, False)
-        End Get
-    End Property
 
-    Public ReadOnly Property Gender_SelfIdentify_Label As String
-        Get
-            Dim dsc As String = ""
-            If Not UserGetLabelDsc("Gender_SelfIdentify", dsc) Then dsc = XperiosLanguage.GetLanguageString("SelfIdentify", "Self Identify")
-            Return dsc
-        End Get
-    End Property
 
-    Public ReadOnly Property Gender_SelfIdentify_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Gender_SelfIdentify")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                ' With no user setting, this flag is shown in every ViewMode. A False value is not
-                ' treated as empty, unlike the value checks on the other fields.
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    Select Case ViewMode
-                        Case Else : Return True
-                    End Select
-                Case Else : Return False
-            End Select
-        End Get
-    End Property
 
-    <VSEditor("tblGender", "Pronoun", MaxLength:=50)>
-    Public ReadOnly Property Gender_Pronoun() As System.String
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return "(Pronoun Value)"
-            End If
-            Return Gender_GenderLK?.Pronoun
-        End Get
-    End Property
 
-    Public ReadOnly Property Gender_Pronoun_Label As String
-        Get
-            Dim dsc As String = ""
-            If Not UserGetLabelDsc("Gender_Pronoun", dsc) Then dsc = XperiosLanguage.GetLanguageString("Pronoun", "Pronoun")
-            Return dsc
-        End Get
-    End Property
 
-    Public ReadOnly Property Gender_Pronoun_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Gender_Pronoun")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    Select Case ViewMode
-                        Case PrimaryKeyState.Undefined
-                            ' Nothing and "" compare equal here, so both an unset pronoun and a
-                            ' missing gender record hide the field in Undefined mode.
-                            If Me.Gender_Pronoun = "" Then
-                                Return False
-                            End If
-                            Return True
-                        Case Else : Return True
-                    End Select
-                Case Else : Return False
-            End Select
-        End Get
-    End Property
 
-    Public ReadOnly Property Gender_Archive_Label As String
-        Get
-            Dim dsc As String = ""
-            If Not UserGetLabelDsc("Gender_Archive", dsc) Then dsc = XperiosLanguage.GetLanguageString("Archive", "Archive")
-            Return dsc
-        End Get
-    End Property
 
-    Public ReadOnly Property Gender_Archive_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Gender_Archive")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                ' The archive flag is shown in every ViewMode when no user setting applies.
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    Select Case ViewMode
-                        Case Else : Return True
-                    End Select
-                Case Else : Return False
-            End Select
-        End Get
-    End Property
 
     ''' <summary>
     ''' Await this before reading the HireID_* properties synchronously. They all read HireID_HireLK

@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class TuitionApplicantViewModel
-    Inherits PupilActivityViewModel
 
 
 #Region "tblTuitionApplicant: Property OfferDetails"
@@ -551,136 +550,9 @@ Partial Public Class TuitionApplicantViewModel
     End Property
 #End Region
 #Region "tblTuitionApplicant: Property PupilFirstName"
-    ''' <summary>
-    ''' The 30-character limit exists only in the editor attribute. Values assigned in code are
-    ''' not cut.
-    ''' </summary>
-    <VSEditor("tblTuitionApplicant", "PupilFirstName", MaxLength:=30)>
-    Public Overloads Property PupilFirstName As String
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return "(PupilFirstName Value)"
-            ElseIf Me.ItemModel IsNot Nothing Then
-                Return Me.ItemModel.PupilFirstName
-            ElseIf Me.LKTuitionApplicantViewModel IsNot Nothing Then
-                Return Me.LKTuitionApplicantViewModel.GetValue(Of String)("PupilFirstName")
-            Else
-                Return Nothing
-            End If
-
-        End Get
-        Set(value As String)
-            ' Nothing is ignored here as well, so an empty string is the only way to clear the
-            ' first name.
-            If value IsNot Nothing Then
-                If Me.ItemModel IsNot Nothing Then
-                    Dim OldValue As String = Me.ItemModel.PupilFirstName
-
-                    If ChangePropertyValue(Me.ItemModel.PupilFirstName, value, "PupilFirstName") Then
-                        RaisePropertyChanged("PupilFirstName")
-                    End If
-
-                    Me.ItemModel.MarkAsModified()
-                    If Me.Attached Then Me.ParentCollection.Modified = True
-                    Me.Modified = True
-                    PropertyModified("PupilFirstName", OldValue, True)
-                End If
-            End If
-
-        End Set
-    End Property
-    Public ReadOnly Property PupilFirstName_Label As String
-        Get
-            Dim LabelDsc As String = ""
-            If Not UserGetLabelDsc("PupilFirstName", LabelDsc) Then
-                LabelDsc = XperiosLanguage.GetLanguageString("PupilFirstName", "Pupil First Name")
-            End If
-
-            Return LabelDsc
-        End Get
-    End Property
-    Public ReadOnly Property PupilFirstName_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("PupilFirstName")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.ShowIfContainsData
-                    If Me.ViewMode = 0 Then
-                        ' As with the email, a Nothing first name counts as empty here and
-                        ' hides the field when ViewMode is 0.
-                        If Me.PupilFirstName = "" Then Return False Else Return True
-                    Else
-                        Return True
-                    End If
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
-    Public ReadOnly Property PupilFirstName_ToolTip As String
-        Get
-            Dim UserToolTip As String = UserDefinedToolTip("PupilFirstName")
-            ' The default tooltip ties the first name to records that have no PupilID.
-            If UserToolTip = "" Then UserToolTip = XperiosLanguage.GetLanguageString("PupilFirstName_ToolTip", "Used when no PupilID")
-            Return UserToolTip
-        End Get
-    End Property
 #End Region
 
 #Region "tblPupilActivity: Property PupilID"
-    ''' <summary>
-    ''' This overrides the base PupilID so that reads and writes go to the tuition applicant
-    ''' item model.
-    ''' </summary>
-    Public Overrides Property PupilID As Guid?
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            ElseIf Me.ItemModel IsNot Nothing Then
-                If Me.ItemModel.PupilID.HasValue Then
-                    Return Me.ItemModel.PupilID
-                Else
-                    Return Nothing
-                End If
-            ElseIf Me.LKTuitionApplicantViewModel IsNot Nothing Then
-                Return Me.LKTuitionApplicantViewModel.GetValue(Of Guid?)("PupilID")
-            Else
-                Return Nothing
-            End If
-
-        End Get
-        Set(value As Guid?)
-            If Me.ItemModel IsNot Nothing Then
-                Dim OldValue As Guid? = Me.ItemModel.PupilID
-
-                ' When the id changes, Visible and the lookup-bound property are notified so
-                ' that dependent fields refresh.
-                If ChangePropertyValue(Me.ItemModel.PupilID, value, "PupilID") Then
-                    RaisePropertyChanged("PupilID")
-                    RaisePropertyChanged("PupilID_Visible")
-                    RaisePropertyChanged("PupilID_PupilIDLK")
-                End If
-
-                Me.ItemModel.MarkAsModified()
-                If Me.Attached Then Me.ParentCollection.Modified = True
-                Me.Modified = True
-                PropertyModified("PupilID", OldValue, True)
-            End If
-        End Set
-    End Property
-    Public Overrides ReadOnly Property PupilID_Label As String
-        Get
-            Dim LabelDsc As String = ""
-            If Not UserGetLabelDsc("PupilID", LabelDsc) Then
-                LabelDsc = XperiosLanguage.GetLanguageString("PupilID", "Pupil ID")
-            End If
-
-            Return LabelDsc
-
-        End Get
-    End Property
     Public Overrides Property PupilID_IsChecked As Boolean
         Get
             Return Me.PupilID.HasValue
@@ -715,13 +587,6 @@ Partial Public Class TuitionApplicantViewModel
                 Case Else
                     Return False
             End Select
-        End Get
-    End Property
-    Public Overrides ReadOnly Property PupilID_ToolTip As String
-        Get
-            Dim UserToolTip As String = UserDefinedToolTip("PupilID")
-            If UserToolTip = "" Then UserToolTip = ""
-            Return UserToolTip
         End Get
     End Property
 #End Region

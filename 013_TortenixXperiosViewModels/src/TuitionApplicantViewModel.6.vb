@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Models
 
 Partial Public Class TuitionApplicantViewModel
 
-    Inherits PupilActivityViewModel
 
   ' Is the Status_TeacherAccepted field visible ?
   Public ReadOnly Property Status_TeacherAccepted_Visible As Boolean

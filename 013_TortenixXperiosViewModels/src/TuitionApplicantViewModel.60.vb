@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class TuitionApplicantViewModel
-    Inherits PupilActivityViewModel
 
     Public Async Function LoadActivityPlanTeachers() As Task(Of ServerReplyContext)
         ' A non-Nothing TeacherSummaryList marks the teachers as loaded, so this block runs once

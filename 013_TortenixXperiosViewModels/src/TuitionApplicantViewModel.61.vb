@@ -3,8 +3,7 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Core.ViewModels
 Imports Tortenix.Core
 
-Public Class TuitionApplicantViewModel
-    Inherits PupilActivityViewModel
+Public Partial Class TuitionApplicantViewModel
 
     Public Overloads Async Function GetItem(ByVal id As Integer, Optional ByVal dependantsMask As Integer = 0) As Task(Of ServerReplyContext)
         IncludeDependantsMask = dependantsMask
@@ -84,10 +83,4 @@ Public Class TuitionApplicantViewModel
         End If
     End Function
 
-    Protected Overloads Overrides Async Function LoadLookupsAsync() As Task(Of Boolean)
-        Await MyBase.LoadLookupsAsync()
-        ' Set after the base load finishes. Callers always receive True.
-        LookupsLoaded = True
-        Return True
-    End Function
 End Class

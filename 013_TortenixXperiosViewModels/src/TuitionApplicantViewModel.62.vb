@@ -3,31 +3,15 @@ Imports Tortenix.Core
 Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.DataProxy
 
-Public Class TuitionApplicantViewModel
-    Inherits PupilActivityViewModel
+Public Partial Class TuitionApplicantViewModel
 
 #Region "Ctor"
-    Public Sub New()
-        MyBase.New()
-    End Sub
 #End Region
 
 #Region "Methods"
 
-    ''' <summary>
-    ''' These overrides only forward to the base implementation.
-    ''' </summary>
-    Public Overrides Async Function EnsureActivityPlan_ActivityPlanLKLoadedAsync() As Task
-        Await MyBase.EnsureActivityPlan_ActivityPlanLKLoadedAsync()
-    End Function
 
-    Public Overrides Async Function EnsureBooker_BookerLKLoadedAsync() As Task
-        Await MyBase.EnsureBooker_BookerLKLoadedAsync()
-    End Function
 
-    Public Overrides Async Function EnsureVenueContactID_ContactLKLoadedAsync() As Task
-        Await MyBase.EnsureVenueContactID_ContactLKLoadedAsync()
-    End Function
 
     Public Overrides Async Function EnsureDebtor_DebtorLKLoadedAsync() As Task
         Await MyBase.EnsureDebtor_DebtorLKLoadedAsync()
@@ -37,21 +21,12 @@ Public Class TuitionApplicantViewModel
         Await MyBase.EnsureTerm1InvoiceLineID_DLInvoiceLineLKLoadedAsync()
     End Function
 
-    Public Overrides Async Function EnsureHireID_HireLKLoadedAsync() As Task
-        Await MyBase.EnsureHireID_HireLKLoadedAsync()
-    End Function
 
     Public Overrides Async Function EnsurePupilID_PupilLKLoadedAsync() As Task
         Await MyBase.EnsurePupilID_PupilLKLoadedAsync()
     End Function
 
-    Public Overrides Async Function EnsureProgressedFrom_TuitionApplicantLKLoadedAsync() As Task
-        Await MyBase.EnsureProgressedFrom_TuitionApplicantLKLoadedAsync()
-    End Function
 
-    Public Overrides Async Function EnsureTransferedFrom_TuitionApplicantLKLoadedAsync() As Task
-        Await MyBase.EnsureTransferedFrom_TuitionApplicantLKLoadedAsync()
-    End Function
 
     Public Sub RaisePropertyChanged_TransferedToTuitionApplicantViewModel()
         ' The returned Task is not awaited, so this returns before the lookup finishes and the
@@ -109,9 +84,6 @@ Public Class TuitionApplicantViewModel
         End If
     End Sub
 
-    Public Overrides Async Function LoadSchoolDetailsAsync() As Task
-        Await MyBase.LoadSchoolDetailsAsync()
-    End Function
 
     ''' <summary>
     ''' Shadows hides the base member, so a call through a base-typed reference runs the base

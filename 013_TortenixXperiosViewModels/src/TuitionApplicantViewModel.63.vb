@@ -6,81 +6,10 @@ Imports Tortenix.Core.ViewModels.TortenixCoreEnums
 Imports Tortenix.Xperios.Models
 
 Partial Public Class TuitionApplicantViewModel
-    Inherits PupilActivityViewModel
 
 #Region "Properties"
-    ''' <summary>
-    ''' This is a typed view over ItemModelBase; both refer to one stored model. ItemModelBase must
-    ''' therefore hold a TuitionApplicantModel or Nothing.
-    ''' </summary>
-    Public Shadows Property ItemModel As TuitionApplicantModel
-        Get
-            Return ItemModelBase
-        End Get
-        Set(value As TuitionApplicantModel)
-            ItemModelBase = value
-        End Set
-    End Property
 
-    Public Overrides Property AcademicYear As Guid?
-        Get
-            ' In design mode the getter returns a fixed value and never reads ItemModel or the
-            ' lookup view model.
-            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode = True Then
-                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
 
-            ElseIf ItemModel IsNot Nothing Then
-                ' If the model's value is empty, execution falls through to Return Nothing below.
-                ' The lookup view model is read only when there is no ItemModel at all. It never
-                ' fills a gap in an existing model.
-                Dim XtmpValue As Guid? = ItemModel.AcademicYear
-                If XtmpValue.HasValue = True Then
-                    Return ItemModel.AcademicYear
-                End If
-            ElseIf LKTuitionApplicantViewModel IsNot Nothing Then
-                Return LKTuitionApplicantViewModel.GetValue(Of Guid?)("AcademicYear")
-            End If
-
-            Return Nothing
-        End Get
-        Set(value As Guid?)
-            ' With no ItemModel the assignment is dropped. Nothing is raised, nothing is marked
-            ' dirty and PropertyModified is not called.
-            If ItemModel IsNot Nothing Then
-                Dim OldValue As Guid? = ItemModel.AcademicYear
-
-                ' OldValue is read before this call so that PropertyModified receives the value
-                ' from before the change. Notifications are raised only when the value really
-                ' changed. The model, the parent collection and Modified are marked dirty on every
-                ' call, including assignments of the same value.
-                If ChangePropertyValue(ItemModel.AcademicYear, value, "AcademicYear") = True Then
-                    RaisePropertyChanged("AcademicYear")
-                    ' Visibility is raised again because, in insert mode, VisibleIfSelected
-                    ' depends on whether a value is set.
-                    RaisePropertyChanged("AcademicYear_Visible")
-                    RaisePropertyChanged("AcademicYear_AcademicYearLK")
-                End If
-                ItemModel.MarkAsModified()
-                ' ParentCollection is marked only for an attached item.
-                If Me.Attached = True Then ParentCollection.Modified = True
-                Modified = True
-
-                PropertyModified("AcademicYear", OldValue, True)
-            End If
-        End Set
-    End Property
-
-    Public Overrides ReadOnly Property AcademicYear_Label As String
-        Get
-            Dim Result As String = ""
-            ' A user-supplied label wins. Otherwise the language table is asked, with the English
-            ' text as its default.
-            If UserGetLabelDsc("AcademicYear", Result) = False Then
-                Result = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("AcademicYear", "Academic Year")
-            End If
-            Return Result
-        End Get
-    End Property
 
     Public Overrides Property AcademicYear_IsChecked As Boolean
         Get
@@ -133,15 +62,6 @@ Partial Public Class TuitionApplicantViewModel
         End Get
     End Property
 
-    Public Overrides ReadOnly Property AcademicYear_ToolTip As String
-        Get
-            ' Tool tips come only from user-defined text. Unlike labels, they have no
-            ' language-table fallback.
-            Dim Result As String = UserDefinedToolTip("AcademicYear")
-            If Result = "" Then Result = ""
-            Return Result
-        End Get
-    End Property
 
     Public ReadOnly Property AcceptedDate_Formatted As String
         Get
@@ -158,51 +78,7 @@ Partial Public Class TuitionApplicantViewModel
         End Get
     End Property
 
-    Public Overrides Property AcceptedDate As Date?
-        Get
-            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode = True Then
-                Return "01-Jan-2000"
 
-            ElseIf ItemModel IsNot Nothing Then
-                Dim XtmpValue As Date? = ItemModel.AcceptedDate
-                If XtmpValue.HasValue = True Then
-                    Return ItemModel.AcceptedDate
-                End If
-            ElseIf LKTuitionApplicantViewModel IsNot Nothing Then
-                Return LKTuitionApplicantViewModel.GetValue(Of Date?)("AcceptedDate")
-            End If
-
-            Return Nothing
-        End Get
-        Set(value As Date?)
-            If ItemModel IsNot Nothing Then
-                Dim OldValue As Date? = ItemModel.AcceptedDate
-
-                If ChangePropertyValue(ItemModel.AcceptedDate, value, "AcceptedDate") = True Then
-                    RaisePropertyChanged("AcceptedDate")
-                    ' AcceptedDate_Formatted is derived from AcceptedDate, so it must be raised
-                    ' whenever the date changes.
-                    RaisePropertyChanged("AcceptedDate_Formatted")
-                    RaisePropertyChanged("AcceptedDate_Visible")
-                End If
-                ItemModel.MarkAsModified()
-                If Me.Attached = True Then ParentCollection.Modified = True
-                Modified = True
-
-                PropertyModified("AcceptedDate", OldValue, True)
-            End If
-        End Set
-    End Property
-
-    Public Overrides ReadOnly Property AcceptedDate_Label As String
-        Get
-            Dim Result As String = ""
-            If UserGetLabelDsc("AcceptedDate", Result) = False Then
-                Result = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("AcceptedDate", "Accepted Date")
-            End If
-            Return Result
-        End Get
-    End Property
 
     Public Overrides Property AcceptedDate_IsChecked As Boolean
         Get
@@ -240,171 +116,15 @@ Partial Public Class TuitionApplicantViewModel
         End Get
     End Property
 
-    Public Overrides ReadOnly Property AcceptedDate_ToolTip As String
-        Get
-            Dim Result As String = UserDefinedToolTip("AcceptedDate")
-            If Result = "" Then Result = ""
-            Return Result
-        End Get
-    End Property
 
-    ''' <summary>
-    ''' Activity is a non-nullable Guid. It has no tick box, and its getter returns the model value
-    ''' without a HasValue check.
-    ''' </summary>
-    <VSEditor("tblTuitionApplicant", "Activity")> Public Property Activity As Guid
-        Get
-            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode = True Then
-                Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
 
-            ElseIf ItemModel IsNot Nothing Then
-                Return ItemModel.Activity
-            ElseIf LKTuitionApplicantViewModel IsNot Nothing Then
-                Return LKTuitionApplicantViewModel.GetValue(Of Guid)("Activity")
-            End If
 
-            Return Nothing
-        End Get
-        Set(value As Guid)
-            If ItemModel IsNot Nothing Then
-                Dim OldValue As Guid = ItemModel.Activity
 
-                If ChangePropertyValue(ItemModel.Activity, value, "Activity") = True Then
-                    ' Activity_Visible is not raised here because its result does not depend on
-                    ' the Activity value.
-                    RaisePropertyChanged("Activity")
-                    RaisePropertyChanged("Activity_ActivityLK")
-                End If
-                ItemModel.MarkAsModified()
-                If Me.Attached = True Then ParentCollection.Modified = True
-                Modified = True
 
-                PropertyModified("Activity", OldValue, True)
-            End If
-        End Set
-    End Property
 
-    Public ReadOnly Property Activity_Label As String
-        Get
-            Dim Result As String = ""
-            If UserGetLabelDsc("Activity", Result) = False Then
-                Result = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("Activity", "Activity")
-            End If
-            Return Result
-        End Get
-    End Property
 
-    Public ReadOnly Property Activity_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("Activity")
-                Case CheckVisibilityEnum.Hidden
-                    Return False
-                Case CheckVisibilityEnum.Visible
-                    Return True
-                ' For Activity, VisibleIfSelected shows the field in every view mode.
-                Case CheckVisibilityEnum.VisibleIfSelected
-                    Dim XViewMode As ViewModeEnum = ViewMode
-                    Return True
-            End Select
-            Return False
-        End Get
-    End Property
 
-    Public ReadOnly Property Activity_ToolTip As String
-        Get
-            Dim Result As String = UserDefinedToolTip("Activity")
-            If Result = "" Then Result = ""
-            Return Result
-        End Get
-    End Property
 
-    <VSEditor("tblTuitionApplicant", "ActivityPlan")> Public Property ActivityPlan As Guid?
-        Get
-            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode = True Then
-                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-
-            ElseIf ItemModel IsNot Nothing Then
-                Dim XtmpValue As Guid? = ItemModel.ActivityPlan
-                If XtmpValue.HasValue = True Then
-                    Return ItemModel.ActivityPlan
-                End If
-            ElseIf LKTuitionApplicantViewModel IsNot Nothing Then
-                Return LKTuitionApplicantViewModel.GetValue(Of Guid?)("ActivityPlan")
-            End If
-
-            Return Nothing
-        End Get
-        Set(value As Guid?)
-            If ItemModel IsNot Nothing Then
-                Dim OldValue As Guid? = ItemModel.ActivityPlan
-
-                If ChangePropertyValue(ItemModel.ActivityPlan, value, "ActivityPlan") = True Then
-                    RaisePropertyChanged("ActivityPlan")
-                    RaisePropertyChanged("ActivityPlan_Visible")
-                    RaisePropertyChanged("ActivityPlan_ActivityPlanLK")
-                End If
-                ItemModel.MarkAsModified()
-                If Me.Attached = True Then ParentCollection.Modified = True
-                Modified = True
-
-                PropertyModified("ActivityPlan", OldValue, True)
-            End If
-        End Set
-    End Property
-
-    Public ReadOnly Property ActivityPlan_Label As String
-        Get
-            Dim Result As String = ""
-            If UserGetLabelDsc("ActivityPlan", Result) = False Then
-                Result = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ActivityPlan", "Activity Plan")
-            End If
-            Return Result
-        End Get
-    End Property
-
-    Public Property ActivityPlan_IsChecked As Boolean
-        Get
-            Return ActivityPlan.HasValue
-        End Get
-        Set(value As Boolean)
-            Dim OldValue As Boolean = ActivityPlan.HasValue
-            ' Ticking alone assigns nothing. ActivityPlan_IsChecked stays False until a plan is
-            ' set some other way; only unticking changes the value here.
-            If value = False Then
-                ActivityPlan = Nothing
-            End If
-            RaisePropertyChanged("ActivityPlan_IsChecked")
-            RaisePropertyChanged("ActivityPlan_Visible")
-
-            PropertyModified("ActivityPlan_IsChecked", OldValue, True)
-        End Set
-    End Property
-
-    Public ReadOnly Property ActivityPlan_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("ActivityPlan")
-                Case CheckVisibilityEnum.Hidden
-                    Return False
-                Case CheckVisibilityEnum.Visible
-                    Return True
-                Case CheckVisibilityEnum.VisibleIfSelected
-                    If ViewMode = ViewModeEnum.Insert Then
-                        If ActivityPlan Is Nothing Then Return False
-                        Return True
-                    End If
-                    Return True
-            End Select
-            Return False
-        End Get
-    End Property
-
-    Public ReadOnly Property ActivityPlan_ToolTip As String
-        Get
-            Dim Result As String = UserDefinedToolTip("ActivityPlan")
-            If Result = "" Then Result = ""
-            Return Result
-        End Get
-    End Property
 
     Public ReadOnly Property ActivityPlanType_Formatted As String
         Get
@@ -433,52 +153,7 @@ Partial Public Class TuitionApplicantViewModel
         End Get
     End Property
 
-    Public Overrides Property ActivityPlanType As String
-        Get
-            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode = True Then
-                Return "G"
 
-            ElseIf ItemModel IsNot Nothing Then
-                ' Unlike the Guid? properties, the plan type getter returns the model value as it
-                ' is, even when it is Nothing or empty.
-                Return ItemModel.ActivityPlanType
-            ElseIf LKTuitionApplicantViewModel IsNot Nothing Then
-                Return LKTuitionApplicantViewModel.GetValue(Of String)("ActivityPlanType")
-            End If
-
-            Return Nothing
-        End Get
-        Set(value As String)
-            ' A Nothing value is ignored, so the plan type cannot be cleared to Nothing through
-            ' this setter. An empty string is still stored.
-            If value Is Nothing Then Exit Property
-            If ItemModel IsNot Nothing Then
-                Dim OldValue As String = ItemModel.ActivityPlanType
-
-                If ChangePropertyValue(ItemModel.ActivityPlanType, value, "ActivityPlanType") = True Then
-                    ' ActivityPlanType_Formatted is raised along with the value because the
-                    ' displayed text is derived from the code.
-                    RaisePropertyChanged("ActivityPlanType")
-                    RaisePropertyChanged("ActivityPlanType_Formatted")
-                End If
-                ItemModel.MarkAsModified()
-                If Me.Attached = True Then ParentCollection.Modified = True
-                Modified = True
-
-                PropertyModified("ActivityPlanType", OldValue, True)
-            End If
-        End Set
-    End Property
-
-    Public Overrides ReadOnly Property ActivityPlanType_Label As String
-        Get
-            Dim Result As String = ""
-            If UserGetLabelDsc("ActivityPlanType", Result) = False Then
-                Result = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ActivityPlanType", "Activity Plan Type")
-            End If
-            Return Result
-        End Get
-    End Property
 
     Public Overrides ReadOnly Property ActivityPlanType_Visible As Boolean
         Get
@@ -500,115 +175,12 @@ Partial Public Class TuitionApplicantViewModel
         End Get
     End Property
 
-    Public ReadOnly Property ActivityPlanType_GroupLesson_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("ActivityPlanType_GroupLesson")
-                Case CheckVisibilityEnum.Hidden
-                    Return False
-                Case CheckVisibilityEnum.Visible
-                    Return True
-                ' These sub-option visibilities treat VisibleIfSelected as visible, whatever plan
-                ' type is currently chosen.
-                Case CheckVisibilityEnum.VisibleIfSelected
-                    Return True
-            End Select
-            Return False
-        End Get
-    End Property
 
-    Public ReadOnly Property ActivityPlanType_IndividualLesson_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("ActivityPlanType_IndividualLesson")
-                Case CheckVisibilityEnum.Hidden
-                    Return False
-                Case CheckVisibilityEnum.Visible
-                    Return True
-                Case CheckVisibilityEnum.VisibleIfSelected
-                    Return True
-            End Select
-            Return False
-        End Get
-    End Property
 
-    Public ReadOnly Property ActivityPlanType_SharedLesson_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("ActivityPlanType_SharedLesson")
-                Case CheckVisibilityEnum.Hidden
-                    Return False
-                Case CheckVisibilityEnum.Visible
-                    Return True
-                Case CheckVisibilityEnum.VisibleIfSelected
-                    Return True
-            End Select
-            Return False
-        End Get
-    End Property
 
-    Public ReadOnly Property ActivityPlanType_Undefined_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("ActivityPlanType_Undefined")
-                Case CheckVisibilityEnum.Hidden
-                    Return False
-                Case CheckVisibilityEnum.Visible
-                    Return True
-                Case CheckVisibilityEnum.VisibleIfSelected
-                    Return True
-            End Select
-            Return False
-        End Get
-    End Property
 
-    Public Overrides ReadOnly Property ActivityPlanType_ToolTip As String
-        Get
-            Dim Result As String = UserDefinedToolTip("ActivityPlanType")
-            If Result = "" Then Result = ""
-            Return Result
-        End Get
-    End Property
 
-    Public Overrides Property ActivityRate As Guid?
-        Get
-            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode = True Then
-                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
 
-            ElseIf ItemModel IsNot Nothing Then
-                Dim XtmpValue As Guid? = ItemModel.ActivityRate
-                If XtmpValue.HasValue = True Then
-                    Return ItemModel.ActivityRate
-                End If
-            ElseIf LKTuitionApplicantViewModel IsNot Nothing Then
-                Return LKTuitionApplicantViewModel.GetValue(Of Guid?)("ActivityRate")
-            End If
-
-            Return Nothing
-        End Get
-        Set(value As Guid?)
-            If ItemModel IsNot Nothing Then
-                Dim OldValue As Guid? = ItemModel.ActivityRate
-
-                If ChangePropertyValue(ItemModel.ActivityRate, value, "ActivityRate") = True Then
-                    RaisePropertyChanged("ActivityRate")
-                    RaisePropertyChanged("ActivityRate_Visible")
-                    RaisePropertyChanged("ActivityRate_ActivityRateLK")
-                End If
-                ItemModel.MarkAsModified()
-                If Me.Attached = True Then ParentCollection.Modified = True
-                Modified = True
-
-                PropertyModified("ActivityRate", OldValue, True)
-            End If
-        End Set
-    End Property
-
-    Public Overrides ReadOnly Property ActivityRate_Label As String
-        Get
-            Dim Result As String = ""
-            If UserGetLabelDsc("ActivityRate", Result) = False Then
-                Result = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ActivityRate", "Activity Rate")
-            End If
-            Return Result
-        End Get
-    End Property
 
     Public Overrides Property ActivityRate_IsChecked As Boolean
         Get
@@ -654,47 +226,7 @@ Partial Public Class TuitionApplicantViewModel
         End Get
     End Property
 
-    Public Overrides ReadOnly Property ActivityRate_ToolTip As String
-        Get
-            Dim Result As String = UserDefinedToolTip("ActivityRate")
-            If Result = "" Then Result = ""
-            Return Result
-        End Get
-    End Property
 
-    Public Overrides Property AdditionalInformationForm As Guid?
-        Get
-            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode = True Then
-                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-
-            ElseIf ItemModel IsNot Nothing Then
-                Dim XtmpValue As Guid? = ItemModel.AdditionalInformationForm
-                If XtmpValue.HasValue = True Then
-                    Return ItemModel.AdditionalInformationForm
-                End If
-            ElseIf LKTuitionApplicantViewModel IsNot Nothing Then
-                Return LKTuitionApplicantViewModel.GetValue(Of Guid?)("AdditionalInformationForm")
-            End If
-
-            Return Nothing
-        End Get
-        Set(value As Guid?)
-            If ItemModel IsNot Nothing Then
-                Dim OldValue As Guid? = ItemModel.AdditionalInformationForm
-
-                If ChangePropertyValue(ItemModel.AdditionalInformationForm, value, "AdditionalInformationForm") = True Then
-                    RaisePropertyChanged("AdditionalInformationForm")
-                    RaisePropertyChanged("AdditionalInformationForm_Visible")
-                    RaisePropertyChanged("AdditionalInformationForm_FormLK")
-                End If
-                ItemModel.MarkAsModified()
-                If Me.Attached = True Then ParentCollection.Modified = True
-                Modified = True
-
-                PropertyModified("AdditionalInformationForm", OldValue, True)
-            End If
-        End Set
-    End Property
 
 #End Region
 

@@ -7,7 +7,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class TuitionApplicantViewModel
-    Inherits PupilActivityViewModel
 
     ''' <summary>
     ''' Visibility of the ledger code. Unlike the getters below, the Notspecified branch has no
@@ -631,91 +630,11 @@ Partial Public Class TuitionApplicantViewModel
         End Get
     End Property
 
-    ''' <summary>
-    '''   Gets the ActivityRate value for this Relationship.
-    ''' </summary>
-    ''' <value>The ActivityRate value.</value>
-    <VSEditor("tblHire", "ActivityRate")>
-    Public ReadOnly Property HireID_ActivityRate As Guid?
-        Get
-            'When in design mode we just return a value which describes the properties value.
-            If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Dim currentFK = HireID_HireLK
-            If currentFK Is Nothing Then Return Nothing
-            Return currentFK.ActivityRate
-        End Get
-    End Property
 
-    Public ReadOnly Property HireID_ActivityRate_Label() As String
-        Get
-            Dim strResult As String = ""
-            If UserGetLabelDsc("HireID_ActivityRate", strResult) = False Then
-                strResult = XperiosLanguage.GetLanguageString("ActivityRate", "Activity Rate")
-            End If
-            Return strResult
-        End Get
-    End Property
 
-    Public ReadOnly Property HireID_ActivityRate_Visible() As Boolean
-        Get
 
-            Select Case UserCodeCheckVisibility("HireID_ActivityRate")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode <> ViewModeEnum.View Then Return True
-                    If HireID_ActivityRate Is Nothing Then Return False Else Return True
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
-    ''' <summary>
-    '''   Gets the VATCode value for this Relationship.
-    ''' </summary>
-    ''' <value>The VATCode value.</value>
-    <VSEditor("tblHire", "VATCode")>
-    Public ReadOnly Property HireID_VATCode As Guid?
-        Get
-            'When in design mode we just return a value which describes the properties value.
-            If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Dim currentFK = HireID_HireLK
-            If currentFK Is Nothing Then Return Nothing
-            Return currentFK.VATCode
-        End Get
-    End Property
 
-    Public ReadOnly Property HireID_VATCode_Label() As String
-        Get
-            Dim strResult As String = ""
-            If UserGetLabelDsc("HireID_VATCode", strResult) = False Then
-                ' The default caption has no space, unlike most defaults here. Keep the key
-                ' unchanged so existing translations still match.
-                strResult = XperiosLanguage.GetLanguageString("VATCode", "VATCode")
-            End If
-            Return strResult
-        End Get
-    End Property
-
-    Public ReadOnly Property HireID_VATCode_Visible() As Boolean
-        Get
-
-            Select Case UserCodeCheckVisibility("HireID_VATCode")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode <> ViewModeEnum.View Then Return True
-                    If HireID_VATCode Is Nothing Then Return False Else Return True
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
     ''' <summary>
     '''   Gets the VATRate value for this Relationship.
@@ -835,49 +754,8 @@ Partial Public Class TuitionApplicantViewModel
         End Get
     End Property
 
-    ''' <summary>
-    '''   Gets the Remission value for this Relationship.
-    ''' </summary>
-    ''' <value>The Remission value.</value>
-    <VSEditor("tblHire", "Remission")>
-    Public ReadOnly Property HireID_Remission As Guid?
-        Get
-            'When in design mode we just return a value which describes the properties value.
-            If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            Dim currentFK = HireID_HireLK
-            If currentFK Is Nothing Then Return Nothing
-            Return currentFK.Remission
-        End Get
-    End Property
 
-    Public ReadOnly Property HireID_Remission_Label() As String
-        Get
-            Dim strResult As String = ""
-            If UserGetLabelDsc("HireID_Remission", strResult) = False Then
-                strResult = XperiosLanguage.GetLanguageString("Remission", "Remission")
-            End If
-            Return strResult
-        End Get
-    End Property
 
-    Public ReadOnly Property HireID_Remission_Visible() As Boolean
-        Get
-
-            Select Case UserCodeCheckVisibility("HireID_Remission")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode <> ViewModeEnum.View Then Return True
-                    ' Only Nothing hides the remission in view mode. This covers both an unset
-                    ' remission and a missing hire.
-                    If HireID_Remission Is Nothing Then Return False Else Return True
-                Case Else
-                    Return False
-            End Select
-        End Get
-    End Property
 
     ''' <summary>
     '''   Gets the RemissionAmt value for this Relationship.
@@ -936,22 +814,6 @@ Partial Public Class TuitionApplicantViewModel
         End Get
     End Property
 
-    ''' <summary>
-    '''   Gets the Bursary1 value for this Relationship.
-    ''' </summary>
-    ''' <value>The Bursary1 value.</value>
-    <VSEditor("tblHire", "Bursary1")>
-    Public ReadOnly Property HireID_Bursary1 As Guid?
-        Get
-            'When in design mode we just return a value which describes the properties value.
-            If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            ' A missing hire returns Nothing here. Because the type is Guid?, it stays
-            ' distinguishable from any real value, unlike the numeric getters.
-            Dim currentFK = HireID_HireLK
-            If currentFK Is Nothing Then Return Nothing
-            Return currentFK.Bursary1
-        End Get
-    End Property
 #End Region
 
 

@@ -4,69 +4,7 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class TuitionApplicantViewModel
-    Inherits PupilActivityViewModel
 
-    ''' <summary>
-    ''' Each field reads from ItemModel when one is set, else from the lookup row in
-    ''' LKTuitionApplicantViewModel, else returns Nothing; writes reach ItemModel only.
-    ''' </summary>
-    Public Overrides Property Term6InvoiceLineID() As Guid?
-        Get
-
-            ' The designer gets a fixed placeholder so bindings render without a loaded record or
-            ' lookup.
-            If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-
-            ' ItemModel takes precedence: when both are set, the lookup row is never read.
-            If ItemModel IsNot Nothing Then
-                If ItemModel.Term6InvoiceLineID.HasValue Then
-                    Return ItemModel.Term6InvoiceLineID
-                Else
-                    Return Nothing
-                End If
-            ElseIf LKTuitionApplicantViewModel IsNot Nothing Then
-                ' Used only when this view model wraps a lookup row and has no item model.
-                Return LKTuitionApplicantViewModel.GetValue(Of Guid?)("Term6InvoiceLineID")
-            Else
-                Return Nothing
-            End If
-
-        End Get
-        Set(ByVal value As Guid?)
-
-            ' With no ItemModel the assignment is silently dropped, so lookup-backed instances are
-            ' read-only.
-            If ItemModel IsNot Nothing Then
-
-                ' Captured before ChangePropertyValue, so PropertyModified receives the prior
-                ' value rather than the new one.
-                Dim OldValue As Guid? = ItemModel.Term6InvoiceLineID
-
-                ' Change notifications, including the dependent _Visible property, are raised only
-                ' when ChangePropertyValue returns True.
-                If ChangePropertyValue(ItemModel.Term6InvoiceLineID, value, "Term6InvoiceLineID") Then
-                    RaisePropertyChanged("Term6InvoiceLineID")
-                    RaisePropertyChanged("Term6InvoiceLineID_Visible")
-                End If
-
-                ' The record and its flags are marked modified on every assignment, whatever
-                ' ChangePropertyValue returned.
-                ItemModel.MarkAsModified()
-
-                ' Only an attached instance belongs to ParentCollection, so only then is the
-                ' collection flagged.
-                If Attached Then
-                    ParentCollection.Modified = True
-                End If
-
-                Modified = True
-
-                PropertyModified("Term6InvoiceLineID", OldValue, True)
-
-            End If
-
-        End Set
-    End Property
 
     Public Overrides ReadOnly Property Term6InvoiceLineID_Label() As String
         Get
@@ -478,18 +416,6 @@ Partial Public Class TuitionApplicantViewModel
 
     End Sub
 
-    ''' <summary>
-    ''' Fetches the record only while ItemLoaded is False, so repeated calls do not reload it.
-    ''' </summary>
-    Public Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
-
-        If Not Me.ItemLoaded Then
-
-            Await GetItemAsync()
-
-        End If
-
-    End Function
 
     Public Overrides Async Function GetItemAsync(Optional ByVal IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
 

@@ -13,7 +13,6 @@ Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class TuitionApplicantViewModel
 
-  Inherits PupilActivityViewModel
 
   ' Property SiblingDiscountValue formatted
   Public ReadOnly Property SiblingDiscountValue_Formatted As String
@@ -114,46 +113,7 @@ Partial Public Class TuitionApplicantViewModel
     End Get
   End Property
 
-  ' Property StartDate
-  Public Overrides Property StartDate() As Date?
-    Get
-      ' Default behaviour. Avoids recursion during design time
-      If (Bootstrapper.IsDesignMode) Then Return CDate("01-Jan-2000")
-      ' Return the corresponding value from the appropriate location
-      If (ItemModel IsNot Nothing) Then Return If(ItemModel.StartDate.HasValue, ItemModel.StartDate, Nothing)
-      If (LKTuitionApplicantViewModel IsNot Nothing) Then Return LKTuitionApplicantViewModel.GetValue(Of Date?)("StartDate")
-      Return Nothing
-    End Get
-    Set(ByVal value As Date?)
-      ' Modify the appropriate data (and only if modified)
-      If (ItemModel IsNot Nothing) Then
-        Dim oldValue As Date? = ItemModel.StartDate
-        If ChangePropertyValue(ItemModel.StartDate, value, "StartDate") Then
-          RaisePropertyChanged("StartDate")
-          RaisePropertyChanged("StartDate_Formatted")
-          ' StartDate_Visible is raised here because in Details view it depends on whether a date
-          ' is set.
-          RaisePropertyChanged("StartDate_Visible")
-        End If
-        ItemModel.MarkAsModified()
-        If Attached Then ParentCollection.Modified = True
-        Modified = True
-        PropertyModified("StartDate", oldValue, True)
-        Return
-      End If
 
-      Exit Property
-    End Set
-  End Property
-
-  ' Property StartDate label
-  Public Overrides ReadOnly Property StartDate_Label As String
-    Get
-      Dim result As String = ""
-      If UserGetLabelDsc("StartDate", result) Then Return result
-      Return XperiosLanguage.GetLanguageString("StartDate", "Start Date")
-    End Get
-  End Property
 
   ' Property StartDate checked
   Public Overrides Property StartDate_IsChecked As Boolean
@@ -191,14 +151,6 @@ Partial Public Class TuitionApplicantViewModel
     End Get
   End Property
 
-  ' Property StartDate tooltip
-  Public Overrides ReadOnly Property StartDate_ToolTip As String
-    Get
-      Dim result As String = UserDefinedToolTip("StartDate")
-      If (result = "") Then result = ""
-      Return result
-    End Get
-  End Property
 
   ' Property Status formatted
   Public ReadOnly Property Status_Formatted As String
@@ -225,48 +177,7 @@ Partial Public Class TuitionApplicantViewModel
     End Get
   End Property
 
-  ' Property Status
-  Public Overrides Property Status() As String
-    Get
-      ' Default behaviour. Avoids recursion during design time
-      If (Bootstrapper.IsDesignMode) Then Return "A"
-      ' Return the corresponding value from the appropriate location
-      If (ItemModel IsNot Nothing) Then Return ItemModel.Status
-      If (LKTuitionApplicantViewModel IsNot Nothing) Then Return LKTuitionApplicantViewModel.GetValue(Of String)("Status")
-      Return Nothing
-    End Get
-    Set(ByVal value As String)
-      ' Nothing is ignored, so this setter cannot clear the status. An empty string is still
-      ' stored.
-      If (value Is Nothing) Then Exit Property
-      ' Modify the appropriate data (and only if modified)
-      If (ItemModel IsNot Nothing) Then
-        Dim oldValue As String = ItemModel.Status
-        ' Notifications are raised only when the status actually changes, but the modification
-        ' bookkeeping below always runs.
-        If ChangePropertyValue(ItemModel.Status, value, "Status") Then
-          RaisePropertyChanged("Status")
-          RaisePropertyChanged("Status_Formatted")
-        End If
-        ItemModel.MarkAsModified()
-        If Attached Then ParentCollection.Modified = True
-        Modified = True
-        PropertyModified("Status", oldValue, True)
-        Return
-      End If
 
-      Exit Property
-    End Set
-  End Property
-
-  ' Property Status label
-  Public Overrides ReadOnly Property Status_Label As String
-    Get
-      Dim result As String = ""
-      If UserGetLabelDsc("Status", result) Then Return result
-      Return XperiosLanguage.GetLanguageString("Status", "Status")
-    End Get
-  End Property
 
   ' Property Status visibility
   Public Overrides ReadOnly Property Status_Visible As Boolean
@@ -286,301 +197,24 @@ Partial Public Class TuitionApplicantViewModel
     End Get
   End Property
 
-  ' Property Status (Active) visibility
-  Public ReadOnly Property Status_Active_Visible As Boolean
-    Get
-      ' Method 1: By definition of the user visibility
-      Select Case UserCodeCheckVisibility("Status_Active")
-        Case TortenixCoreEnums.CheckVisibilityEnum.[False] : Return False
-        Case TortenixCoreEnums.CheckVisibilityEnum.[True] : Return True
-        ' UseCode shows this status option with no further check. The same holds for the other
-        ' per-status options below.
-        Case TortenixCoreEnums.CheckVisibilityEnum.UseCode : Return True
-      End Select
-      Return False
-    End Get
-  End Property
 
-  ' Property Status (Cancelled) visibility
-  Public ReadOnly Property Status_Cancelled_Visible As Boolean
-    Get
-      ' Method 1: By definition of the user visibility
-      Select Case UserCodeCheckVisibility("Status_Cancelled")
-        Case TortenixCoreEnums.CheckVisibilityEnum.[False] : Return False
-        Case TortenixCoreEnums.CheckVisibilityEnum.[True] : Return True
-        Case TortenixCoreEnums.CheckVisibilityEnum.UseCode : Return True
-      End Select
-      Return False
-    End Get
-  End Property
 
-  ' Property Status (OfferDeclined) visibility
-  Public ReadOnly Property Status_OfferDeclined_Visible As Boolean
-    Get
-      ' Method 1: By definition of the user visibility
-      Select Case UserCodeCheckVisibility("Status_OfferDeclined")
-        Case TortenixCoreEnums.CheckVisibilityEnum.[False] : Return False
-        Case TortenixCoreEnums.CheckVisibilityEnum.[True] : Return True
-        Case TortenixCoreEnums.CheckVisibilityEnum.UseCode : Return True
-      End Select
-      Return False
-    End Get
-  End Property
 
-  ' Property Status (Evaluating) visibility
-  Public ReadOnly Property Status_Evaluating_Visible As Boolean
-    Get
-      ' Method 1: By definition of the user visibility
-      Select Case UserCodeCheckVisibility("Status_Evaluating")
-        Case TortenixCoreEnums.CheckVisibilityEnum.[False] : Return False
-        Case TortenixCoreEnums.CheckVisibilityEnum.[True] : Return True
-        Case TortenixCoreEnums.CheckVisibilityEnum.UseCode : Return True
-      End Select
-      Return False
-    End Get
-  End Property
 
-  ' Property Status (ModificationRequested) visibility
-  Public ReadOnly Property Status_ModificationRequested_Visible As Boolean
-    Get
-      ' Method 1: By definition of the user visibility
-      Select Case UserCodeCheckVisibility("Status_ModificationRequested")
-        Case TortenixCoreEnums.CheckVisibilityEnum.[False] : Return False
-        Case TortenixCoreEnums.CheckVisibilityEnum.[True] : Return True
-        Case TortenixCoreEnums.CheckVisibilityEnum.UseCode : Return True
-      End Select
-      Return False
-    End Get
-  End Property
 
-  ' Property Status (OfferPlaced) visibility
-  Public ReadOnly Property Status_OfferPlaced_Visible As Boolean
-    Get
-      ' Method 1: By definition of the user visibility
-      Select Case UserCodeCheckVisibility("Status_OfferPlaced")
-        Case TortenixCoreEnums.CheckVisibilityEnum.[False] : Return False
-        Case TortenixCoreEnums.CheckVisibilityEnum.[True] : Return True
-        Case TortenixCoreEnums.CheckVisibilityEnum.UseCode : Return True
-      End Select
-      Return False
-    End Get
-  End Property
 
-  ' Property Status (QueuedToSchedule) visibility
-  Public ReadOnly Property Status_QueuedToSchedule_Visible As Boolean
-    Get
-      ' Method 1: By definition of the user visibility
-      Select Case UserCodeCheckVisibility("Status_QueuedToSchedule")
-        Case TortenixCoreEnums.CheckVisibilityEnum.[False] : Return False
-        Case TortenixCoreEnums.CheckVisibilityEnum.[True] : Return True
-        Case TortenixCoreEnums.CheckVisibilityEnum.UseCode : Return True
-      End Select
-      Return False
-    End Get
-  End Property
 
-  ' Property Status (RequestedCancellation) visibility
-  Public ReadOnly Property Status_RequestedCancellation_Visible As Boolean
-    Get
-      ' Method 1: By definition of the user visibility
-      Select Case UserCodeCheckVisibility("Status_RequestedCancellation")
-        Case TortenixCoreEnums.CheckVisibilityEnum.[False] : Return False
-        Case TortenixCoreEnums.CheckVisibilityEnum.[True] : Return True
-        Case TortenixCoreEnums.CheckVisibilityEnum.UseCode : Return True
-      End Select
-      Return False
-    End Get
-  End Property
 
-  ' Property Status (ValidationRequired) visibility
-  Public ReadOnly Property Status_ValidationRequired_Visible As Boolean
-    Get
-      ' Method 1: By definition of the user visibility
-      Select Case UserCodeCheckVisibility("Status_ValidationRequired")
-        Case TortenixCoreEnums.CheckVisibilityEnum.[False] : Return False
-        Case TortenixCoreEnums.CheckVisibilityEnum.[True] : Return True
-        Case TortenixCoreEnums.CheckVisibilityEnum.UseCode : Return True
-      End Select
-      Return False
-    End Get
-  End Property
 
-  ' Property Status (Waiting) visibility
-  Public ReadOnly Property Status_Waiting_Visible As Boolean
-    Get
-      ' Method 1: By definition of the user visibility
-      Select Case UserCodeCheckVisibility("Status_Waiting")
-        Case TortenixCoreEnums.CheckVisibilityEnum.[False] : Return False
-        Case TortenixCoreEnums.CheckVisibilityEnum.[True] : Return True
-        Case TortenixCoreEnums.CheckVisibilityEnum.UseCode : Return True
-      End Select
-      Return False
-    End Get
-  End Property
 
-  ' Property Status (Progressing) visibility
-  Public ReadOnly Property Status_Progressing_Visible As Boolean
-    Get
-      ' Method 1: By definition of the user visibility
-      Select Case UserCodeCheckVisibility("Status_Progressing")
-        Case TortenixCoreEnums.CheckVisibilityEnum.[False] : Return False
-        Case TortenixCoreEnums.CheckVisibilityEnum.[True] : Return True
-        Case TortenixCoreEnums.CheckVisibilityEnum.UseCode : Return True
-      End Select
-      Return False
-    End Get
-  End Property
 
-  ' Property Status tooltip
-  Public Overrides ReadOnly Property Status_ToolTip As String
-    Get
-      Dim result As String = UserDefinedToolTip("Status")
-      ' When no user tooltip is defined, this falls back to the "Status_ToolTip" language string.
-      If (result = "") Then result = XperiosLanguage.GetLanguageString("Status_ToolTip", "A-Application State, T-In Tuition State, C-Cancelled State")
-      Return result
-    End Get
-  End Property
 
-  ' Property Subject
-  <VSEditor("tblTuitionApplicant", "Subject")>
-  Public Property Subject() As Guid?
-    Get
-      ' Default behaviour. Avoids recursion during design time
-      If (Bootstrapper.IsDesignMode) Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-      ' Return the corresponding value from the appropriate location
-      If (ItemModel IsNot Nothing) Then Return If(ItemModel.Subject.HasValue, ItemModel.Subject, Nothing)
-      If (LKTuitionApplicantViewModel IsNot Nothing) Then Return LKTuitionApplicantViewModel.GetValue(Of Guid?)("Subject")
-      Return Nothing
-    End Get
-    Set(ByVal value As Guid?)
-      ' Modify the appropriate data (and only if modified)
-      If (ItemModel IsNot Nothing) Then
-        Dim oldValue As Guid? = ItemModel.Subject
-        If ChangePropertyValue(ItemModel.Subject, value, "Subject") Then
-          RaisePropertyChanged("Subject")
-          ' Subject_Visible depends on Subject.HasValue in Details view, so it must be refreshed
-          ' when Subject changes.
-          RaisePropertyChanged("Subject_Visible")
-          ' This lets the bound lookup selection show the new Subject.
-          RaisePropertyChanged("Subject_SubjectLK")
-        End If
-        ItemModel.MarkAsModified()
-        If Attached Then ParentCollection.Modified = True
-        Modified = True
-        PropertyModified("Subject", oldValue, True)
-        Return
-      End If
 
-      Exit Property
-    End Set
-  End Property
 
-  ' Property Subject label
-  Public ReadOnly Property Subject_Label As String
-    Get
-      Dim result As String = ""
-      If UserGetLabelDsc("Subject", result) Then Return result
-      Return XperiosLanguage.GetLanguageString("Subject", "Subject")
-    End Get
-  End Property
 
-  ' Property Subject checked
-  Public Property Subject_IsChecked As Boolean
-    Get
-      ' The checkbox is derived from Subject and has no state of its own.
-      Return Subject.HasValue
-    End Get
-    Set(ByVal value As Boolean)
-      Dim oldValue As Boolean = Subject.HasValue
-      If (Not value) Then
-        ' Clearing goes through the Subject setter, so the change is recorded like a direct edit.
-        Subject = Nothing
-      Else
-        ' With no subjects to choose from, Subject stays unset. The notifications below make the
-        ' checkbox read HasValue again, so it returns to unchecked.
-        If (Me.AvailableSubjectLK.Count = 0) Then
-          DisplayMessage("Select " & Subject_Label, "No 'Subjects' found. Please close this form and define at least one 'Subject' in order to select this option")
-        Else
-          ' Checking the box picks the first available subject, not one chosen by the user.
-          Subject_SubjectLK = Me.AvailableSubjectLK(0)
-          RaisePropertyChanged("Subject_SubjectLK")
-        End If
-      End If
-      ' This is raised on every path, including the empty-list path, so the bound checkbox always
-      ' shows the real state of Subject.
-      RaisePropertyChanged("Subject_IsChecked")
-      RaisePropertyChanged("Subject_Visible")
-      ' This is logged even when the empty list left Subject unchanged.
-      PropertyModified("Subject_IsChecked", oldValue, True)
-    End Set
-  End Property
 
-  ' Property Subject visibility
-  Public ReadOnly Property Subject_Visible As Boolean
-    Get
-      ' Method 1: By definition of the user visibility
-      Select Case UserCodeCheckVisibility("Subject")
-        Case TortenixCoreEnums.CheckVisibilityEnum.[False] : Return False
-        Case TortenixCoreEnums.CheckVisibilityEnum.[True] : Return True
-        Case TortenixCoreEnums.CheckVisibilityEnum.UseCode
-          If ViewMode <> TortenixCoreEnums.ViewModeEnum.Details Then Return True
-          ' In Details view the field is hidden when no subject is set.
-          If (Not Subject.HasValue) Then Return False
-          Return True
-      End Select
-      Return False
-    End Get
-  End Property
 
-  ' Property Subject tooltip
-  Public ReadOnly Property Subject_ToolTip As String
-    Get
-      Dim result As String = UserDefinedToolTip("Subject")
-      If (result = "") Then result = ""
-      Return result
-    End Get
-  End Property
 
-  ' Property Subsidy
-  <VSEditor("tblTuitionApplicant", "Subsidy")>
-  Public Overrides Property Subsidy() As Guid?
-    Get
-      ' Default behaviour. Avoids recursion during design time
-      If (Bootstrapper.IsDesignMode) Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-      ' Return the corresponding value from the appropriate location
-      If (ItemModel IsNot Nothing) Then Return If(ItemModel.Subsidy.HasValue, ItemModel.Subsidy, Nothing)
-      If (LKTuitionApplicantViewModel IsNot Nothing) Then Return LKTuitionApplicantViewModel.GetValue(Of Guid?)("Subsidy")
-      Return Nothing
-    End Get
-    Set(ByVal value As Guid?)
-      ' Modify the appropriate data (and only if modified)
-      If (ItemModel IsNot Nothing) Then
-        Dim oldValue As Guid? = ItemModel.Subsidy
-        If ChangePropertyValue(ItemModel.Subsidy, value, "Subsidy") Then
-          RaisePropertyChanged("Subsidy")
-          RaisePropertyChanged("Subsidy_Visible")
-          ' This lets the bound lookup selection show the new Subsidy.
-          RaisePropertyChanged("Subsidy_SubsidyLK")
-        End If
-        ItemModel.MarkAsModified()
-        If Attached Then ParentCollection.Modified = True
-        Modified = True
-        PropertyModified("Subsidy", oldValue, True)
-        Return
-      End If
-
-      Exit Property
-    End Set
-  End Property
-
-  ' Property Subsidy label
-  Public Overrides ReadOnly Property Subsidy_Label As String
-    Get
-      Dim result As String = ""
-      If UserGetLabelDsc("Subsidy", result) Then Return result
-      Return XperiosLanguage.GetLanguageString("Subsidy", "Subsidy")
-    End Get
-  End Property
 
   ' Property Subsidy checked
   Public Overrides Property Subsidy_IsChecked As Boolean

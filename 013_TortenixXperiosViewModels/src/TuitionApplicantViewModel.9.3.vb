@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Shared.ViewModels
 
 Partial Public Class TuitionApplicantViewModel
-    Inherits PupilActivityViewModel
 
 
 
@@ -38,70 +37,9 @@ Partial Public Class TuitionApplicantViewModel
             Return False
         End Get
     End Property
-    Public Overrides ReadOnly Property Term4InvoiceLineID_ToolTip As String
-        Get
-            ' The tooltip comes only from the user-defined source; there is no language-table
-            ' fallback as there is for labels.
-            Dim sValue As String = UserDefinedToolTip("Term4InvoiceLineID")
-            If sValue = "" Then
-                sValue = ""
-            End If
-            Return sValue
-        End Get
-    End Property
 #End Region
 
 #Region "Term5InvoiceLineID"
-    Public Overrides Property Term5InvoiceLineID As Guid?
-        Get
-            ' In design mode no model is read and a fixed value is returned. After that the
-            ' item model wins over the lookup view model, and with neither the property reads
-            ' as empty.
-            If Bootstrapper.IsDesignMode Then
-                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            ElseIf ItemModel IsNot Nothing Then
-                If ItemModel.Term5InvoiceLineID.HasValue Then
-                    Return ItemModel.Term5InvoiceLineID
-                Else
-                    Return Nothing
-                End If
-            ElseIf Me.LKTuitionApplicantViewModel IsNot Nothing Then
-                Return Me.LKTuitionApplicantViewModel.GetValue(Of Guid?)("Term5InvoiceLineID")
-            Else
-                Return Nothing
-            End If
-        End Get
-        Set(value As Guid?)
-            If ItemModel IsNot Nothing Then
-                Dim oldValue As Guid? = ItemModel.Term5InvoiceLineID
-                ' Change events are raised only when ChangePropertyValue reports a real
-                ' change, while the modified marks after this block always run.
-                If Me.ChangePropertyValue(Of Guid?)(ItemModel.Term5InvoiceLineID, value, "Term5InvoiceLineID") Then
-                    RaisePropertyChanged("Term5InvoiceLineID")
-                    ' Visibility depends on HasValue in list mode, so it is re-raised together
-                    ' with the value.
-                    RaisePropertyChanged("Term5InvoiceLineID_Visible")
-                End If
-                ItemModel.MarkAsModified()
-                If Me.Attached Then
-                    ParentCollection.Modified = True
-                End If
-                Me.Modified = True
-                Me.PropertyModified(Of Guid?)("Term5InvoiceLineID", oldValue, True)
-            End If
-        End Set
-    End Property
-    Public Overrides ReadOnly Property Term5InvoiceLineID_Label As String
-        Get
-            Dim sValue As String = ""
-            ' A user-defined label takes precedence. Otherwise the language table is searched
-            ' by field name, with the given English text as its fallback.
-            If Not UserGetLabelDsc("Term5InvoiceLineID", sValue) Then
-                sValue = XperiosLanguage.GetLanguageString("Term5InvoiceLineID", "Term 5Invoice Line ID")
-            End If
-            Return sValue
-        End Get
-    End Property
     ''' <summary>
     ''' The checked state is derived from HasValue and is never stored, so setting it only has
     ''' an effect through the value it writes.
@@ -146,59 +84,9 @@ Partial Public Class TuitionApplicantViewModel
             Return False
         End Get
     End Property
-    Public Overrides ReadOnly Property Term5InvoiceLineID_ToolTip As String
-        Get
-            Dim sValue As String = UserDefinedToolTip("Term5InvoiceLineID")
-            If sValue = "" Then
-                sValue = ""
-            End If
-            Return sValue
-        End Get
-    End Property
 #End Region
 
 #Region "Term6InvoiceLineID"
-    Public Overrides Property Term6InvoiceLineID As Guid?
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            ElseIf ItemModel IsNot Nothing Then
-                If ItemModel.Term6InvoiceLineID.HasValue Then
-                    Return ItemModel.Term6InvoiceLineID
-                Else
-                    Return Nothing
-                End If
-            ElseIf Me.LKTuitionApplicantViewModel IsNot Nothing Then
-                Return Me.LKTuitionApplicantViewModel.GetValue(Of Guid?)("Term6InvoiceLineID")
-            Else
-                Return Nothing
-            End If
-        End Get
-        Set(value As Guid?)
-            If ItemModel IsNot Nothing Then
-                Dim oldValue As Guid? = ItemModel.Term6InvoiceLineID
-                If Me.ChangePropertyValue(Of Guid?)(ItemModel.Term6InvoiceLineID, value, "Term6InvoiceLineID") Then
-                    RaisePropertyChanged("Term6InvoiceLineID")
-                    RaisePropertyChanged("Term6InvoiceLineID_Visible")
-                End If
-                ItemModel.MarkAsModified()
-                If Me.Attached Then
-                    ParentCollection.Modified = True
-                End If
-                Me.Modified = True
-                Me.PropertyModified(Of Guid?)("Term6InvoiceLineID", oldValue, True)
-            End If
-        End Set
-    End Property
-    Public Overrides ReadOnly Property Term6InvoiceLineID_Label As String
-        Get
-            Dim sValue As String = ""
-            If Not UserGetLabelDsc("Term6InvoiceLineID", sValue) Then
-                sValue = XperiosLanguage.GetLanguageString("Term6InvoiceLineID", "Term 6Invoice Line ID")
-            End If
-            Return sValue
-        End Get
-    End Property
     Public Overrides Property Term6InvoiceLineID_IsChecked As Boolean
         Get
             Return Term6InvoiceLineID.HasValue
@@ -235,62 +123,9 @@ Partial Public Class TuitionApplicantViewModel
             Return False
         End Get
     End Property
-    Public Overrides ReadOnly Property Term6InvoiceLineID_ToolTip As String
-        Get
-            Dim sValue As String = UserDefinedToolTip("Term6InvoiceLineID")
-            If sValue = "" Then
-                sValue = ""
-            End If
-            Return sValue
-        End Get
-    End Property
 #End Region
 
 #Region "TransferedFrom"
-    Public Overrides Property TransferedFrom As Guid?
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            ElseIf ItemModel IsNot Nothing Then
-                If ItemModel.TransferedFrom.HasValue Then
-                    Return ItemModel.TransferedFrom
-                Else
-                    Return Nothing
-                End If
-            ElseIf Me.LKTuitionApplicantViewModel IsNot Nothing Then
-                Return Me.LKTuitionApplicantViewModel.GetValue(Of Guid?)("TransferedFrom")
-            Else
-                Return Nothing
-            End If
-        End Get
-        Set(value As Guid?)
-            If ItemModel IsNot Nothing Then
-                Dim oldValue As Guid? = ItemModel.TransferedFrom
-                If Me.ChangePropertyValue(Of Guid?)(ItemModel.TransferedFrom, value, "TransferedFrom") Then
-                    RaisePropertyChanged("TransferedFrom")
-                    RaisePropertyChanged("TransferedFrom_Visible")
-                    ' The lookup selection is derived from TransferedFrom, so it is re-raised
-                    ' to keep a bound picker in step.
-                    RaisePropertyChanged("TransferedFrom_TransferedFromLK")
-                End If
-                ItemModel.MarkAsModified()
-                If Me.Attached Then
-                    ParentCollection.Modified = True
-                End If
-                Me.Modified = True
-                Me.PropertyModified(Of Guid?)("TransferedFrom", oldValue, True)
-            End If
-        End Set
-    End Property
-    Public Overrides ReadOnly Property TransferedFrom_Label As String
-        Get
-            Dim sValue As String = ""
-            If Not UserGetLabelDsc("TransferedFrom", sValue) Then
-                sValue = XperiosLanguage.GetLanguageString("TransferedFrom", "Transfered From")
-            End If
-            Return sValue
-        End Get
-    End Property
     ''' <summary>
     ''' The checked state is derived from TransferedFrom.HasValue.
     ''' </summary>
@@ -331,147 +166,12 @@ Partial Public Class TuitionApplicantViewModel
             Return False
         End Get
     End Property
-    Public Overrides ReadOnly Property TransferedFrom_ToolTip As String
-        Get
-            Dim sValue As String = UserDefinedToolTip("TransferedFrom")
-            If sValue = "" Then
-                sValue = ""
-            End If
-            Return sValue
-        End Get
-    End Property
 #End Region
 
 #Region "TuitionApplicant"
-    <VSEditor("tblTuitionApplicant", "TuitionApplicant")>
-    Public Property TuitionApplicant As Guid
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            ElseIf ItemModel IsNot Nothing Then
-                Return ItemModel.TuitionApplicant
-            ElseIf Me.LKTuitionApplicantViewModel IsNot Nothing Then
-                ' Without an item model the applicant is read from the lookup's "ID" field,
-                ' not from a "TuitionApplicant" field, unlike the other properties here.
-                Return Me.LKTuitionApplicantViewModel.GetValue(Of Guid)("ID")
-            Else
-                ' In Visual Basic, Nothing for a non-nullable Guid gives the default Guid
-                ' value, not a null, so callers cannot tell this case from a read value.
-                Return Nothing
-            End If
-        End Get
-        Set(value As Guid)
-            ' Writes only reach an item model. When the value comes from the lookup view
-            ' model, assignments are dropped without error.
-            If ItemModel IsNot Nothing Then
-                ' The old value is captured before ChangePropertyValue so PropertyModified is
-                ' given the value that was there before the change.
-                Dim oldValue As Guid = ItemModel.TuitionApplicant
-                If Me.ChangePropertyValue(Of Guid)(ItemModel.TuitionApplicant, value, "TuitionApplicant") Then
-                    RaisePropertyChanged("TuitionApplicant")
-                End If
-                ' The modified flags below are set even when ChangePropertyValue reports no
-                ' change, so assigning the same value still marks the record and its list as
-                ' edited.
-                ItemModel.MarkAsModified()
-                ' Only an attached item flags its parent collection; a detached item marks
-                ' only itself and its model.
-                If Me.Attached Then
-                    ParentCollection.Modified = True
-                End If
-                Me.Modified = True
-                Me.PropertyModified(Of Guid)("TuitionApplicant", oldValue, True)
-            End If
-        End Set
-    End Property
-    ''' <summary>
-    ''' This property and the other applicant members below are not overrides, unlike most of
-    ''' this class, so they are declared here rather than in the base view model.
-    ''' </summary>
-    Public ReadOnly Property TuitionApplicant_Label As String
-        Get
-            Dim sValue As String = ""
-            If Not UserGetLabelDsc("TuitionApplicant", sValue) Then
-                sValue = XperiosLanguage.GetLanguageString("TuitionApplicant", "Tuition Applicant")
-            End If
-            Return sValue
-        End Get
-    End Property
-    Public ReadOnly Property TuitionApplicant_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("TuitionApplicant")
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleFalse
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleTrue
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.VisibleUserCheck
-                    ' The applicant is shown in every view mode under the user-check rule,
-                    ' including lists, even when no value is held.
-                    Select Case Me.ViewMode
-                        Case Else
-                            Return True
-                    End Select
-                Case Else
-                    Return False
-            End Select
-            Return False
-        End Get
-    End Property
-    Public ReadOnly Property TuitionApplicant_ToolTip As String
-        Get
-            Dim sValue As String = UserDefinedToolTip("TuitionApplicant")
-            If sValue = "" Then
-                sValue = ""
-            End If
-            Return sValue
-        End Get
-    End Property
 #End Region
 
 #Region "VATCode"
-    Public Overrides Property VATCode As Guid?
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            ElseIf ItemModel IsNot Nothing Then
-                If ItemModel.VATCode.HasValue Then
-                    Return ItemModel.VATCode
-                Else
-                    Return Nothing
-                End If
-            ElseIf Me.LKTuitionApplicantViewModel IsNot Nothing Then
-                Return Me.LKTuitionApplicantViewModel.GetValue(Of Guid?)("VATCode")
-            Else
-                Return Nothing
-            End If
-        End Get
-        Set(value As Guid?)
-            If ItemModel IsNot Nothing Then
-                Dim oldValue As Guid? = ItemModel.VATCode
-                If Me.ChangePropertyValue(Of Guid?)(ItemModel.VATCode, value, "VATCode") Then
-                    RaisePropertyChanged("VATCode")
-                    RaisePropertyChanged("VATCode_Visible")
-                    ' The lookup selection is derived from VATCode and is re-raised with it.
-                    RaisePropertyChanged("VATCode_VATCodeLK")
-                End If
-                ItemModel.MarkAsModified()
-                If Me.Attached Then
-                    ParentCollection.Modified = True
-                End If
-                Me.Modified = True
-                Me.PropertyModified(Of Guid?)("VATCode", oldValue, True)
-            End If
-        End Set
-    End Property
-    Public Overrides ReadOnly Property VATCode_Label As String
-        Get
-            Dim sValue As String = ""
-            If Not UserGetLabelDsc("VATCode", sValue) Then
-                sValue = XperiosLanguage.GetLanguageString("VATCode", "VATCode")
-            End If
-            Return sValue
-        End Get
-    End Property
     ''' <summary>
     ''' The checked state is derived from VATCode.HasValue, so the setter below controls it only
     ''' through the code it assigns.
@@ -517,15 +217,6 @@ Partial Public Class TuitionApplicantViewModel
                     Return False
             End Select
             Return False
-        End Get
-    End Property
-    Public Overrides ReadOnly Property VATCode_ToolTip As String
-        Get
-            Dim sValue As String = UserDefinedToolTip("VATCode")
-            If sValue = "" Then
-                sValue = ""
-            End If
-            Return sValue
         End Get
     End Property
 #End Region
@@ -709,43 +400,6 @@ Partial Public Class TuitionApplicantViewModel
 #End Region
 
 #Region "VenueContactID"
-    ''' <summary>
-    ''' VenueContactID is non-nullable and has no IsChecked, label or visibility members in this
-    ''' class.
-    ''' </summary>
-    <VSEditor("tblTuitionApplicant", "VenueContactID")>
-    Public Property VenueContactID As Guid
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            ElseIf ItemModel IsNot Nothing Then
-                Return ItemModel.VenueContactID
-            ElseIf Me.LKTuitionApplicantViewModel IsNot Nothing Then
-                Return Me.LKTuitionApplicantViewModel.GetValue(Of Guid)("VenueContactID")
-            Else
-                ' As with TuitionApplicant, Nothing here yields the default Guid value because
-                ' the property is not nullable.
-                Return Nothing
-            End If
-        End Get
-        Set(value As Guid)
-            If ItemModel IsNot Nothing Then
-                Dim oldValue As Guid = ItemModel.VenueContactID
-                If Me.ChangePropertyValue(Of Guid)(ItemModel.VenueContactID, value, "VenueContactID") Then
-                    RaisePropertyChanged("VenueContactID")
-                    ' There is no visibility property for this field, so only the value and
-                    ' its lookup selection are raised.
-                    RaisePropertyChanged("VenueContactID_VenueContactIDLK")
-                End If
-                ItemModel.MarkAsModified()
-                If Me.Attached Then
-                    ParentCollection.Modified = True
-                End If
-                Me.Modified = True
-                Me.PropertyModified(Of Guid)("VenueContactID", oldValue, True)
-            End If
-        End Set
-    End Property
 #End Region
 
 #End Region

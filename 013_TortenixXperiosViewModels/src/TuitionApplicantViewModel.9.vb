@@ -1,7 +1,6 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public Class TuitionApplicantViewModel
-    Inherits PupilActivityViewModel
 
 #Region "ActivityPlan_LK"
 

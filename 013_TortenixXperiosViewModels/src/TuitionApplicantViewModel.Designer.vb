@@ -7,7 +7,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.ViewModels.Base
 
 Partial Public Class TuitionApplicantViewModel
-    Inherits PupilActivityViewModel
 
     '-- PupilID
 #Region "PupilID"

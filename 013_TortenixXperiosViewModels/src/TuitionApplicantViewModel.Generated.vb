@@ -7,7 +7,6 @@ Imports System.Threading
 
 Partial Public Class TuitionApplicantViewModel
 
-    Inherits PupilActivityViewModel
 
     ''' <summary>
     ''' Every field below follows one pattern: a value read through a lookup object, a _Label,
@@ -439,21 +438,6 @@ Partial Public Class TuitionApplicantViewModel
             Return sReturn
         End Get
     End Property
-    Public ReadOnly Property TransferedFrom_ActivityDsc_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("TransferedFrom_ActivityDsc")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-            End Select
-            Select Case ViewMode
-                Case TortenixCoreEnums.ViewModeEnum.Normal
-                    If TransferedFrom_ActivityDsc = "" Then
-                        Return False
-                    End If
-            End Select
-            Return True
-        End Get
-    End Property
     <VSEditor("", "Area")>
     Public ReadOnly Property TransferedFrom_Area As Guid?
         Get
@@ -520,86 +504,6 @@ Partial Public Class TuitionApplicantViewModel
             Return True
         End Get
     End Property
-    <VSEditor("tblVATCode", "VATCodeDsc", MaxLength:=30)>
-    Public ReadOnly Property VATCode_VATCodeDsc As String
-        Get
-            If Bootstrapper.IsDesignMode Then Return "(VATCodeDsc Value)"
-            ' When there is no VAT lookup this gives Nothing, which the "" test in the
-            ' visibility rule treats as empty.
-            Return VATCode_VATCodeLK?.VATCodeDsc
-        End Get
-    End Property
-    Public ReadOnly Property VATCode_VATCodeDsc_Label As String
-        Get
-            Dim sReturn As String = ""
-            If UserGetLabelDsc("VATCode_VATCodeDsc", sReturn) = False Then
-                sReturn = XperiosLanguage.GetLanguageString("VATCodeDsc", "VATCode")
-            End If
-            Return sReturn
-        End Get
-    End Property
-    Public ReadOnly Property VATCode_VATCodeDsc_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("VATCode_VATCodeDsc")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-            End Select
-            Select Case ViewMode
-                Case TortenixCoreEnums.ViewModeEnum.Normal
-                    If VATCode_VATCodeDsc = "" Then
-                        Return False
-                    End If
-            End Select
-            Return True
-        End Get
-    End Property
-    <VSEditor("tblVATCode", "VATRate")>
-    Public ReadOnly Property VATCode_VATRate As Decimal
-        Get
-            If Bootstrapper.IsDesignMode Then Return 1
-            ' A missing VAT lookup collapses to 0D, so this property is never Nothing. A
-            ' missing code cannot be told apart from a zero rate: both format as "0" and both
-            ' hide the rate in Normal mode.
-            Return If(VATCode_VATCodeLK?.VATRate, 0D)
-        End Get
-    End Property
-    Public ReadOnly Property VATCode_VATRate_Formatted As String
-        Get
-            Dim sReturn As String = ""
-            If UserGetFormattedValue("VATCode_VATRate", sReturn) = False Then
-                ' No percent sign or scaling is added. In a culture with a point decimal
-                ' separator, a stored 20 shows as "20" and 0.2 shows as "0.2".
-                sReturn = String.Format("{0}", VATCode_VATRate)
-            End If
-            Return sReturn
-        End Get
-    End Property
-    Public ReadOnly Property VATCode_VATRate_Label As String
-        Get
-            Dim sReturn As String = ""
-            If UserGetLabelDsc("VATCode_VATRate", sReturn) = False Then
-                sReturn = XperiosLanguage.GetLanguageString("VATRate", "VATRate")
-            End If
-            Return sReturn
-        End Get
-    End Property
-    Public ReadOnly Property VATCode_VATRate_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("VATCode_VATRate")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-            End Select
-            Select Case ViewMode
-                Case TortenixCoreEnums.ViewModeEnum.Normal
-                    ' The rate is never Nothing, so this test hides both a genuine zero rate
-                    ' and a missing VAT code.
-                    If VATCode_VATRate = 0 Then
-                        Return False
-                    End If
-            End Select
-            Return True
-        End Get
-    End Property
     <VSEditor("tblVATCode", "VATCodeRef", MaxLength:=30)>
     Public ReadOnly Property VATCode_VATCodeRef As String
         Get
@@ -629,28 +533,6 @@ Partial Public Class TuitionApplicantViewModel
                     If VATCode_VATCodeRef = "" Then
                         Return False
                     End If
-            End Select
-            Return True
-        End Get
-    End Property
-    Public ReadOnly Property VATCode_Archive_Label As String
-        Get
-            Dim sReturn As String = ""
-            If UserGetLabelDsc("VATCode_Archive", sReturn) = False Then
-                sReturn = XperiosLanguage.GetLanguageString("Archive", "Archive")
-            End If
-            Return sReturn
-        End Get
-    End Property
-    Public ReadOnly Property VATCode_Archive_Visible As Boolean
-        Get
-            Select Case UserCodeCheckVisibility("VATCode_Archive")
-                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-            End Select
-            ' The case list is empty, so Archive is visible in every view mode unless a user
-            ' hook hides it.
-            Select Case ViewMode
             End Select
             Return True
         End Get

@@ -1,5 +1,4 @@
 Partial Public Class TuitionApplicantViewModel
-    Inherits PupilActivityViewModel
 
     ''' <summary>
     ''' Cached lookup record for Remission. The getter refetches it whenever its ID no longer

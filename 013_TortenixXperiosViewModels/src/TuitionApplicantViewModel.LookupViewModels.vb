@@ -5,13 +5,6 @@ Partial Public Class TuitionApplicantViewModel
 
 #Region "Lookup Methods"
 
-    Protected Overrides Async Function LoadLookupsAsync() As Task(Of Boolean)
-        Await LoadLookupModelsAsync()
-        ' LookupsLoaded is set and True returned unconditionally once LoadLookupModelsAsync
-        ' completes.
-        LookupsLoaded = True
-        Return True
-    End Function
 
     Private Async Function LoadBookerLookupAsync() As Task
         Await EnsureBooker_BookerLKLoadedAsync()

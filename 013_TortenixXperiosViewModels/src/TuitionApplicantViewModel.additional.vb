@@ -9,81 +9,10 @@ Imports Tortenix.Xperios.Core
 
 '/ Class: TuitionApplicantViewModel
 Partial Public Class TuitionApplicantViewModel
-  Inherits PupilActivityViewModel
 
-  Public ReadOnly Property TransferedFrom_Bursary2Amt_Visible As Boolean
-    Get
-      ' A user-code Hide or Show overrides the default. Only Notspecified falls through to the
-      ' value test, and any other enum value hides the field.
-      Select Case UserCodeCheckVisibility("TransferedFrom_Bursary2Amt")
-        Case TortenixCoreEnums.CheckVisibilityEnum.Hide
-          Return False
-        Case TortenixCoreEnums.CheckVisibilityEnum.Show
-          Return True
-        Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          ' Only ViewMode 0 hides a zero amount. In every other view mode the field shows even
-          ' when it is 0.
-          If Me.ViewMode = 0 Then
-            If Me.TransferedFrom_Bursary2Amt = 0 Then Return False
-          End If
-          Return True
-        Case Else
-          ' An enum value other than Hide, Show or Notspecified hides the field rather than
-          ' showing it.
-          Return False
-      End Select
-    End Get
-  End Property
 
-  <VSEditor("tblTuitionApplicant", "Remission")>
-  Public ReadOnly Property TransferedFrom_Remission As Guid?
-    Get
-      ' The designer gets fixed sample values, so bound controls render with content and pass the
-      ' visibility tests without data.
-      If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-      ' The link is read once into a local, so the null test and the field read use the same
-      ' object.
-      Dim lvSafeLink = Me.TransferedFrom_TuitionApplicantLK
-      ' With no source record, a Guid? returns null here, unlike the Decimal fields, which fall
-      ' back to 0.
-      If lvSafeLink Is Nothing Then Return Nothing
-      Return lvSafeLink.Remission
-    End Get
-  End Property
 
-  Public ReadOnly Property TransferedFrom_Remission_Label As String
-    Get
-      Dim lvLabel As String = ""
-      ' A label supplied by user code wins. Otherwise the language string keyed by the column name
-      ' is used, with the English text as its fallback.
-      If Not UserGetLabelDsc("TransferedFrom_Remission", lvLabel) Then
-        lvLabel = XperiosLanguage.GetLanguageString("Remission", "Remission")
-      End If
-      Return lvLabel
-    End Get
-  End Property
 
-  Public ReadOnly Property TransferedFrom_Remission_Visible As Boolean
-    Get
-      Select Case UserCodeCheckVisibility("TransferedFrom_Remission")
-        Case TortenixCoreEnums.CheckVisibilityEnum.Hide
-          Return False
-        Case TortenixCoreEnums.CheckVisibilityEnum.Show
-          Return True
-        Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          ' Only ViewMode 0 hides a null Remission. Other view modes show the field even when it
-          ' has no value.
-          If Me.ViewMode = 0 Then
-            ' In design mode the sample is Guid.Empty, which still HasValue, so the field shows in
-            ' the designer. Only a missing link or a null Remission hides it.
-            If Not Me.TransferedFrom_Remission.HasValue Then Return False
-          End If
-          Return True
-        Case Else
-          Return False
-      End Select
-    End Get
-  End Property
 
   <VSEditor("tblTuitionApplicant", "RemissionAmt")>
   Public ReadOnly Property TransferedFrom_RemissionAmt As Decimal
@@ -146,43 +75,8 @@ Partial Public Class TuitionApplicantViewModel
     End Get
   End Property
 
-  <VSEditor("tblTuitionApplicant", "Subsidy")>
-  Public ReadOnly Property TransferedFrom_Subsidy As Guid?
-    Get
-      If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-      Dim lvSafeLink = Me.TransferedFrom_TuitionApplicantLK
-      If lvSafeLink Is Nothing Then Return Nothing
-      Return lvSafeLink.Subsidy
-    End Get
-  End Property
 
-  Public ReadOnly Property TransferedFrom_Subsidy_Label As String
-    Get
-      Dim lvLabel As String = ""
-      If Not UserGetLabelDsc("TransferedFrom_Subsidy", lvLabel) Then
-        lvLabel = XperiosLanguage.GetLanguageString("Subsidy", "Subsidy")
-      End If
-      Return lvLabel
-    End Get
-  End Property
 
-  Public ReadOnly Property TransferedFrom_Subsidy_Visible As Boolean
-    Get
-      Select Case UserCodeCheckVisibility("TransferedFrom_Subsidy")
-        Case TortenixCoreEnums.CheckVisibilityEnum.Hide
-          Return False
-        Case TortenixCoreEnums.CheckVisibilityEnum.Show
-          Return True
-        Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          If Me.ViewMode = 0 Then
-            If Not Me.TransferedFrom_Subsidy.HasValue Then Return False
-          End If
-          Return True
-        Case Else
-          Return False
-      End Select
-    End Get
-  End Property
 
   <VSEditor("tblTuitionApplicant", "SubsidyAmt")>
   Public ReadOnly Property TransferedFrom_SubsidyAmt As Decimal
@@ -236,99 +130,12 @@ Partial Public Class TuitionApplicantViewModel
     End Get
   End Property
 
-  <VSEditor("tblTuitionApplicant", "DiscountDsc", MaxLength:=255)>
-  Public ReadOnly Property TransferedFrom_DiscountDsc As String
-    Get
-      ' The sample text is non-empty, so the ViewMode 0 rule keeps the field visible in the
-      ' designer.
-      If Bootstrapper.IsDesignMode Then Return "(DiscountDsc Value)"
-      Dim lvSafeLink = Me.TransferedFrom_TuitionApplicantLK
-      ' With no source record a string field returns Nothing. The visibility test treats this as
-      ' "".
-      If lvSafeLink Is Nothing Then Return Nothing
-      Return lvSafeLink.DiscountDsc
-    End Get
-  End Property
 
-  Public ReadOnly Property TransferedFrom_DiscountDsc_Label As String
-    Get
-      Dim lvLabel As String = ""
-      If Not UserGetLabelDsc("TransferedFrom_DiscountDsc", lvLabel) Then
-        lvLabel = XperiosLanguage.GetLanguageString("DiscountDsc", "Discount")
-      End If
-      Return lvLabel
-    End Get
-  End Property
 
-  Public ReadOnly Property TransferedFrom_DiscountDsc_Visible As Boolean
-    Get
-      Select Case UserCodeCheckVisibility("TransferedFrom_DiscountDsc")
-        Case TortenixCoreEnums.CheckVisibilityEnum.Hide
-          Return False
-        Case TortenixCoreEnums.CheckVisibilityEnum.Show
-          Return True
-        Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          If Me.ViewMode = 0 Then
-            ' In VB a Nothing string compares equal to "", so this also hides the field when there
-            ' is no source record, not only when the text is blank.
-            If Me.TransferedFrom_DiscountDsc = "" Then Return False
-          End If
-          Return True
-        Case Else
-          Return False
-      End Select
-    End Get
-  End Property
 
-  <VSEditor("tblTuitionApplicant", "Discount")>
-  Public ReadOnly Property TransferedFrom_Discount As Decimal
-    Get
-      If Bootstrapper.IsDesignMode Then Return 1
-      Dim lvSafeLink = Me.TransferedFrom_TuitionApplicantLK
-      ' With no source record this gives 0. The formatted text then shows a zero currency amount
-      ' rather than an empty string.
-      If lvSafeLink Is Nothing Then Return Nothing
-      Return lvSafeLink.Discount
-    End Get
-  End Property
 
-  Public ReadOnly Property TransferedFrom_Discount_Formatted As String
-    Get
-      Dim lvFormatted As String = ""
-      If Not UserGetFormattedValue("TransferedFrom_Discount", lvFormatted) Then
-        lvFormatted = String.Format("{0:c}", Me.TransferedFrom_Discount)
-      End If
-      Return lvFormatted
-    End Get
-  End Property
 
-  Public ReadOnly Property TransferedFrom_Discount_Label As String
-    Get
-      Dim lvLabel As String = ""
-      If Not UserGetLabelDsc("TransferedFrom_Discount", lvLabel) Then
-        lvLabel = XperiosLanguage.GetLanguageString("Discount", "Discount")
-      End If
-      Return lvLabel
-    End Get
-  End Property
 
-  Public ReadOnly Property TransferedFrom_Discount_Visible As Boolean
-    Get
-      Select Case UserCodeCheckVisibility("TransferedFrom_Discount")
-        Case TortenixCoreEnums.CheckVisibilityEnum.Hide
-          Return False
-        Case TortenixCoreEnums.CheckVisibilityEnum.Show
-          Return True
-        Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          If Me.ViewMode = 0 Then
-            If Me.TransferedFrom_Discount = 0 Then Return False
-          End If
-          Return True
-        Case Else
-          Return False
-      End Select
-    End Get
-  End Property
 
   <VSEditor("tblTuitionApplicant", "SiblingDiscountType", MaxLength:=1)>
   Public ReadOnly Property TransferedFrom_SiblingDiscountType As String
@@ -766,83 +573,10 @@ Partial Public Class TuitionApplicantViewModel
     End Get
   End Property
 
-  <VSEditor("tblTuitionApplicant", "Narrative", MaxLength:=255)>
-  Public ReadOnly Property TransferedFrom_Narrative As String
-    Get
-      If Bootstrapper.IsDesignMode Then Return "(Narrative Value)"
-      Dim lvSafeLink = Me.TransferedFrom_TuitionApplicantLK
-      If lvSafeLink Is Nothing Then Return Nothing
-      Return lvSafeLink.Narrative
-    End Get
-  End Property
 
-  Public ReadOnly Property TransferedFrom_Narrative_Label As String
-    Get
-      Dim lvLabel As String = ""
-      If Not UserGetLabelDsc("TransferedFrom_Narrative", lvLabel) Then
-        lvLabel = XperiosLanguage.GetLanguageString("Narrative", "Narrative")
-      End If
-      Return lvLabel
-    End Get
-  End Property
 
-  Public ReadOnly Property TransferedFrom_Narrative_Visible As Boolean
-    Get
-      Select Case UserCodeCheckVisibility("TransferedFrom_Narrative")
-        Case TortenixCoreEnums.CheckVisibilityEnum.Hide
-          Return False
-        Case TortenixCoreEnums.CheckVisibilityEnum.Show
-          Return True
-        Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          If Me.ViewMode = 0 Then
-            ' This is true for both Nothing and "", so a missing source record hides the field in
-            ' ViewMode 0.
-            If Me.TransferedFrom_Narrative = "" Then Return False
-          End If
-          Return True
-        Case Else
-          Return False
-      End Select
-    End Get
-  End Property
 
-  <VSEditor("tblTuitionApplicant", "FinishDate")>
-  Public ReadOnly Property TransferedFrom_FinishDate As Date?
-    Get
-      ' CDate parses this sample string using the current culture. It is used only in design mode.
-      If Bootstrapper.IsDesignMode Then Return CDate("01-Jan-2000")
-      Dim lvSafeLink = Me.TransferedFrom_TuitionApplicantLK
-      ' With no source record this returns a null Date?, which the formatted text turns into "".
-      If lvSafeLink Is Nothing Then Return Nothing
-      Return lvSafeLink.FinishDate
-    End Get
-  End Property
 
-  Public ReadOnly Property TransferedFrom_FinishDate_Formatted As String
-    Get
-      Dim lvFormatted As String = ""
-      If Not UserGetFormattedValue("TransferedFrom_FinishDate", lvFormatted) Then
-        ' A null date, including a missing source record, leaves the text as "" rather than
-        ' formatting Nothing.
-        If Me.TransferedFrom_FinishDate.HasValue Then
-          ' This uses the UI culture, while the currency fields call String.Format with no
-          ' provider and so follow the current culture. The two can differ. The pattern gives a
-          ' two-digit day, the culture's abbreviated month name and a two-digit year.
-          lvFormatted = String.Format(Thread.CurrentThread.CurrentUICulture, "{0:dd-MMM-yy}", Me.TransferedFrom_FinishDate)
-        End If
-      End If
-      Return lvFormatted
-    End Get
-  End Property
 
-  Public ReadOnly Property TransferedFrom_FinishDate_Label As String
-    Get
-      Dim lvLabel As String = ""
-      If Not UserGetLabelDsc("TransferedFrom_FinishDate", lvLabel) Then
-        lvLabel = XperiosLanguage.GetLanguageString("FinishDate", "Finish Date")
-      End If
-      Return lvLabel
-    End Get
-  End Property
 
 End Class

@@ -8,7 +8,6 @@ Imports Tortenix.Core.ViewModels
 Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Shared.ViewModels
 Partial Public Class TuitionApplicantViewModel
-    Inherits PupilActivityViewModel
 
 #Region "Property: InterestSource"
 

@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.Core
 
 
 Partial Public Class TuitionApplicantViewModelCollection
-    Inherits ViewModelCollectionBase
 
 #Region "Retrieve Methods"
 

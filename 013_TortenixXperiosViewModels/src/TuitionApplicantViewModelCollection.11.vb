@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class TuitionApplicantViewModelCollection
-	Inherits ViewModelCollection(Of TuitionApplicantViewModel, TuitionApplicantModel)
 
 
 #Region "Methods: Paged List Retrieval"

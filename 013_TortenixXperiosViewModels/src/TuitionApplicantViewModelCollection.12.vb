@@ -7,7 +7,6 @@ Imports SkiaSharp
 Imports System.Transactions
 
 Partial Public Class TuitionApplicantViewModelCollection
-    Inherits InternalModelListCollection(Of TuitionApplicantModel)
 
     ''' <summary>
     ''' Loads the applicants for one debtor. The other three loaders follow the same steps and

@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class TuitionApplicantViewModelCollection
-  Inherits ViewModelCollectionBase
 
   ''' <summary>
   ''' Load the items from the system based on a hire ID

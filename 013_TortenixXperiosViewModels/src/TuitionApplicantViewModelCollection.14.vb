@@ -10,7 +10,6 @@ Imports Tortenix.Xperios.Models
 Imports System.Runtime.CompilerServices
 
 Partial Public Class TuitionApplicantViewModelCollection
-    Inherits ViewModelCollectionBase(Of TuitionApplicantViewModel, TuitionApplicantModel)
 
 #Region "Get Items by Parent Keys"
 

@@ -7,7 +7,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class TuitionApplicantViewModelCollection
-Inherits ViewModelModule(Of TuitionApplicantModel)
 
     ''' <summary>
     ''' Each query builds a new proxy that honours UseMaster. ClearList is passed unchanged to

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class TuitionApplicantViewModelCollection
-    Inherits ListBaseViewModel
 
 #Region "Data Loading - List"
 

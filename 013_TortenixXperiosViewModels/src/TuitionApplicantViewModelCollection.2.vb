@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class TuitionApplicantViewModelCollection
-    Inherits ListBaseCollectionViewModel(Of TuitionApplicantViewModel, TuitionApplicantModel)
 
     Public Async Function GetLookupListAsync(Optional Predicate As String = "", Optional ClearList As Boolean = True) As Task(Of ServerReplyContext)
 

@@ -13,7 +13,6 @@ Option Infer On
 '  use the Solution Wide Find/Replace function with a case sensitive option
 
 Partial Class TuitionApplicantViewModelCollection
-    Inherits ApiViewModelCollectionBase(Of TuitionApplicantViewModel)
 
 #Region "PartBase Method Overrides"
 

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class TuitionApplicantViewModelCollection
-    Inherits ObservableCollectionBase(Of IPupilActivityViewModel)
 
     ''' <summary>
     ''' Loads applicants for one venue contact. With ClearList False, existing entries are kept and

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class TuitionApplicantViewModelCollection
-    Inherits ListViewModelCollectionBase(Of TuitionApplicantViewModel, LKTuitionApplicantModel, LKTuitionApplicantViewModel)
 
 
     ''' <summary>

@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class TuitionApplicantViewModelCollection
-    Inherits BaseViewModelCollection(Of TuitionApplicantViewModel, TuitionApplicantModel)
 
 #Region "Lookups"
 

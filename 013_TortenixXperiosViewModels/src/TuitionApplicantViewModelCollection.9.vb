@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class TuitionApplicantViewModelCollection
-    Inherits XperiosViewModelCollection(Of TuitionApplicantViewModel)
 
     Public Async Function GetLookupByPupilIDStatusAsync(ByVal PupilID As Guid, ByVal Status As String, Optional ByVal ClearList As Boolean = True) As Task(Of ServerReplyContext)
 

@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Extensions
 
 Partial Public Class TuitionApplicantViewModelCollection
-    Inherits NotifiyingLoadedItemsViewModels
 
 #Region "Header Lables"
         ''' <summary>

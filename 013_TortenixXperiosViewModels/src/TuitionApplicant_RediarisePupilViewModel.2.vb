@@ -14,28 +14,7 @@ Imports Tortenix.Xperios.DataProxy
 Partial Public Class TuitionApplicant_RediarisePupilViewModel
   Inherits ListItemBaseViewModel
   
-  ''' <summary>
-  ''' DirectCast throws if ParentListCollection holds another collection type. When it is Nothing,
-  ''' as it stays in design mode, this returns Nothing.
-  ''' </summary>
-  Public Shadows ReadOnly Property ParentCollection As TuitionApplicant_RediarisePupilViewModelCollection
-    Get
-      Return DirectCast(ParentListCollection, TuitionApplicant_RediarisePupilViewModelCollection)
-    End Get
-  End Property
   
-  ''' <summary>
-  ''' Return the current record as a TuitionApplicant_RediarisePupilModel
-  ''' </summary>
-  ''' <value>The item model.</value>
-  Public Shadows Property ItemModel As TuitionApplicant_RediarisePupilModel
-    Get
-      Return DirectCast(ItemModelBase, TuitionApplicant_RediarisePupilModel)
-    End Get
-    Set(value As TuitionApplicant_RediarisePupilModel)
-      ItemModelBase = value
-    End Set
-  End Property
   
   <VSEditor("", "NoOfDiaryRecordsAdded")>
   Public Property NoOfDiaryRecordsAdded As Integer
@@ -138,48 +117,6 @@ Partial Public Class TuitionApplicant_RediarisePupilViewModel
     End Get
   End Property
   
-  ''' <summary> Create A Cut Down TuitionApplicant_RediarisePupil-ViewModel Object With The Specified SubModel And Dependancies. </summary>
-  ''' <remarks> Designer Generated Function Should Not Be Edited Directly Or An Infinite Loop Will Occur. </remarks>
-  Public Sub New(ParentCollection As TuitionApplicant_RediarisePupilViewModelCollection, Attach As Boolean)
-    MyBase.New()
-    
-    'Only attach to the parent collection outside design mode
-    If Not Bootstrapper.IsDesignMode Then
-      ' In design mode this is skipped and Attach is ignored. ParentCollection then stays
-      ' Nothing, and both parent getters return Nothing through the ?. operator.
-      Me.ParentListCollection = ParentCollection
-      Me.Attached = Attach
-      
-      If Attach Then
-        ' An attached item adds itself to VmList, so callers must not add it again.
-        Me.ParentCollection.VmList.Add(Me)
-        
-      End If
-    End If
-    ItemTypeDsc = "TuitionApplicant_RediarisePupils"
-    
-    InitialiseViewModel()
-    
-    DefineMenuToolBar()
-    
-  End Sub
   
-  ''' <summary> Attempt To Define <em>TuitionApplicant_RediarisePupil-ViewModel</em> Object, By Passing The New Object a Blank SubModel. </summary>
-  ''' <returns>New TuitionApplicant_RediarisePupilViewModel Object Based On A Blank Model.</returns>
-  ''' <remarks> 
-  ''' Designer Generated Function Should Not Be Edited Directly Or An Infinite Loop Will Occur.
-  ''' </remarks>
-  Public Shared ReadOnly Property TuitionApplicant_RediarisePupilViewModel_DesignMode As TuitionApplicant_RediarisePupilViewModel
-    Get
-      ' Outside design mode this attaches the item to a new, otherwise unused collection. The
-      ' model is assigned only after the constructor has run InitialiseViewModel.
-      Dim NewTuitionApplicant_RediarisePupilVM = New TuitionApplicant_RediarisePupilViewModel(New TuitionApplicant_RediarisePupilViewModelCollection(), True)
-      Dim NewTuitionApplicant_RediarisePupilModel As New TuitionApplicant_RediarisePupilModel()
-      NewTuitionApplicant_RediarisePupilVM.ItemModelBase = NewTuitionApplicant_RediarisePupilModel
-      
-      Return NewTuitionApplicant_RediarisePupilVM
-      
-    End Get
-  End Property
   
 End Class

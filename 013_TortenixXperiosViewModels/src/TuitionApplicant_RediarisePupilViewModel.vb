@@ -116,7 +116,7 @@ Public Class TuitionApplicant_RediarisePupilViewModelCollection
 
 End Class
 
-Public Class TuitionApplicant_RediarisePupilViewModel
+Public Partial Class TuitionApplicant_RediarisePupilViewModel
     Inherits ListItemBaseViewModel
 
 #Region " Constructor "

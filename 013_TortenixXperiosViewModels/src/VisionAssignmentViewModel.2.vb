@@ -10,7 +10,6 @@ Partial Public Class VisionAssignmentViewModel
 
 
 #Region "Properties"
-    Private _VisionAssignmentItemViewModelCollection As VisionAssignmentItemViewModelCollection
 #End Region
 
 #Region "Constructor"
@@ -57,7 +56,6 @@ Partial Public Class VisionAssignmentViewModel
 #End Region
 
 #Region "LK Properties"
-    Private m_TeacherLK As List(Of LKTeacherViewModel)
     Public Property TeacherLK As List(Of LKTeacherViewModel)
         Get
             If Me.ParentCollection IsNot Nothing Then
@@ -87,7 +85,6 @@ Partial Public Class VisionAssignmentViewModel
     End Property
 
 
-    Private m_VisionPeriodLK As List(Of LKVisionPeriodViewModel)
     Public Property VisionPeriodLK As List(Of LKVisionPeriodViewModel)
         Get
             If Me.ParentCollection IsNot Nothing Then
@@ -117,7 +114,6 @@ Partial Public Class VisionAssignmentViewModel
     End Property
 
 
-    Private m_VisionWorkflowLK As List(Of LKVisionWorkflowViewModel)
     Public Property VisionWorkflowLK As List(Of LKVisionWorkflowViewModel)
         Get
             If Me.ParentCollection IsNot Nothing Then
@@ -147,7 +143,6 @@ Partial Public Class VisionAssignmentViewModel
     End Property
 
 
-    Private m_VisionWorkflowItemLK As List(Of LKVisionWorkflowItemViewModel)
     Public Property VisionWorkflowItemLK As List(Of LKVisionWorkflowItemViewModel)
         Get
             If Me.ParentCollection IsNot Nothing Then

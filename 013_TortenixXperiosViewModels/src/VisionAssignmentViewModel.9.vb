@@ -1,18 +1,7 @@
 Partial Public Class VisionAssignmentViewModel
     Inherits ListModifyItemBaseViewModel
 
-	''' <summary>
-	''' Screen model for one vision assignment. Each Partner_ field comes in a set: the value, read
-	''' from Partner_TeacherLK; a _Label; a _Visible rule; and, for dates, a _Formatted string. A
-	''' per-field override from the User* hooks always wins over the built-in default.
-	''' </summary>
-	Property Moderator As Guid?
 
-	''' <summary>
-	''' Unlike the Partner_ fields below, this has no VSEditor attribute and is not read through
-	''' Partner_TeacherLK here.
-	''' </summary>
-	Public ReadOnly Property Partner_QualifiedTeacher As Boolean
 
 	Public ReadOnly Property Partner_QualifiedTeacher_Visible As Boolean
 		Get

@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class WorkingTimeViewModel
-    Inherits ListModifyItemBaseViewModel(Of WorkingTimeModel)
 
     Public Async Function UpdateLKDataAsync(WorkingTimeProxy As WorkingTimeProxy) As Task
 

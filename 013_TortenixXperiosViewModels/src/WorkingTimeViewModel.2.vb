@@ -6,7 +6,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports System.Threading
 
 Partial Public Class WorkingTimeViewModel
-    Inherits ListModifyItemBaseViewModel
 
 
     <VSEditor("tblWorkingTime", "MondayAMFinish")>

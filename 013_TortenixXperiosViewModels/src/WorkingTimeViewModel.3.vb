@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Common
 Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 Partial Public Class WorkingTimeViewModel
-    Inherits Tortenix.Xperios.ViewModels.ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' Every field here follows one pattern. The value property reads ItemModel first, then

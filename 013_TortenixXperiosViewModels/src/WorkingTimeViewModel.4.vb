@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.DataProxy
 
 Partial Public Class WorkingTimeViewModel
-    Inherits ListModifyItemBaseViewModel
 
     Public ReadOnly Property SundayPMStart_Label() As String
         Get

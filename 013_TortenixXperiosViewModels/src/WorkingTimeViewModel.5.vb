@@ -4,7 +4,6 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.ViewModels.TortenixCoreEnums
 
 Partial Public Class WorkingTimeViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' Tooltip for TuesdayAMFinish. A tooltip set by user code wins; otherwise the localized text

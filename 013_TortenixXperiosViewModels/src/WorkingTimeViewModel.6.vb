@@ -3,7 +3,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class WorkingTimeViewModel
-    Inherits ListModifyItemBaseViewModel
 
 #Region "Model UI Binding Properties"
 

@@ -2,7 +2,6 @@ Imports System.Threading.Tasks
 Imports Tortenix.Xperios.Core
 
 Partial Public Class WorkingTimeViewModel
-    Inherits ListModifyItemBaseViewModel
 #Region "Generated Code"
 #Region "ContactID_LK"
     <VSEditor("tblContact", "Latitude")>

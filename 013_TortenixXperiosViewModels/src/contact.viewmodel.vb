@@ -1,5 +1,4 @@
 Partial Public Class ContactViewModel
-    Inherits RecordCardBaseViewModel(Of Tortenix.Xperios.Models.ContactModel)
     Implements IActivityServiceViewModel
 
     ''' <summary>

@@ -6,7 +6,6 @@ Imports System.ComponentModel.DataAnnotations
 Imports Tortenix.Xperios.Core.CoreEnums
 
 Partial Public Class GroupEquipmentOrderViewModel
-    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' A label set through UserGetLabelDsc takes priority. Only when it returns False is the

@@ -64,15 +64,6 @@ Partial Public Class DLJournalViewModel
 
 #Region "DataObject-Specific Filter/Join Routines"
 
-    'DataObject-specific ensure* for Debtor_DebtorLK
-    Public Overridable Async Function EnsureDebtor_DebtorLKLoadedAsync() As Task
-        'MainObject = doclnk
-        'LinkedDataObject = debtor
-        Await EnsureLoadedAsync(Of DebtorModel, DLJournalModel, ItemIDType)(_ModelCacheLoader:=AddressOf GetAllDebtorModelCacheAsync,
-                            _joincriteria:=AddressOf __Debtor_DebtorLKEnsureLoadedModelJoinCriteriaFunc,
-                            _filter:=AddressOf __Debtor_DebtorLKLoadedFilterFunc,
-                            _nullfilter:=AddressOf __Debtor_DebtorLKNullFilterFunc)
-    End Function
 
     Protected Overridable Function __Debtor_DebtorLKEnsureLoadedModelJoinCriteriaFunc(debtorModel As DebtorModel, dljournalModel As DLJournalModel) As Boolean
         ' A debtor links only when both the identifier and the deleted flag match. A debtor
@@ -95,15 +86,6 @@ Partial Public Class DLJournalViewModel
         Return False
     End Function
 
-    'DataObject-specific ensure* for InvoiceTransID_DLInvoiceLK
-    Public Overridable Async Function EnsureInvoiceTransID_DLInvoiceLKLoadedAsync() As Task
-        'MainObject = doclnk
-        'LinkedDataObject = dltrans
-        Await EnsureLoadedAsync(Of DLInvoiceModel, DLJournalModel, ItemIDType)(_ModelCacheLoader:=AddressOf GetAllDLInvoiceModelCacheAsync,
-                            _joincriteria:=AddressOf __InvoiceTransID_DLInvoiceLKEnsureLoadedModelJoinCriteriaFunc,
-                            _filter:=AddressOf __InvoiceTransID_DLInvoiceLKLoadedFilterFunc,
-                            _nullfilter:=AddressOf __InvoiceTransID_DLInvoiceLKNullFilterFunc)
-    End Function
 
     Protected Overridable Function __InvoiceTransID_DLInvoiceLKEnsureLoadedModelJoinCriteriaFunc(dlinvoiceModel As DLInvoiceModel, dljournalModel As DLJournalModel) As Boolean
         ' The invoice must match on both identifier and deleted flag.

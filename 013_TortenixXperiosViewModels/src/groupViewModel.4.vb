@@ -5,7 +5,6 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class GroupViewModel
-    Inherits RecordCardBaseViewModel(Of Models.GroupModel)
 
     Implements IPupilActivityParentViewModel, IActivityServiceViewModel
 

@@ -14,7 +14,7 @@ Namespace Global.Tortenix.Galsania.ViewModels
     ''' it; otherwise they come from the LKAuditionApplicantViewModel lookup. It also owns the
     ''' applicant's item and time slot collections.
     ''' </summary>
-    Public Class AuditionApplicantViewModel
+    Public Partial Class AuditionApplicantViewModel
         Inherits PupilActivityViewModel
 
 

@@ -9,7 +9,6 @@ Imports Tortenix.Galsania.ViewModels.Utils
 
 Namespace Global.Tortenix.Galsania.ViewModels
     Partial Public Class TeacherViewModel
-        Inherits RecordCardBaseViewModel(Of Models.TeacherModel)
         Implements IContactTypeViewModel, IActivityClientViewModel
         ''' <summary>
         ''' Queues this record for sync based on its model state: an update when added or modified,
