@@ -53,9 +53,16 @@ Public Class DataEnums
         ''' in ObjectStateActionEnum.
         ''' </summary>
         Deleted = 4
+        ' Callers' spellings of Deleted: rows still in this state after AcceptAllChanges are
+        ' dropped from the list.
+        DeletedEnum = Deleted
+        DeleteNew = Deleted
     End Enum
     ''' <summary>Determines what records are updated when a major data update is undertaken</summary>
     Public Enum SyncSplitModeEnum
+        ' The cache sync asks for no split: the full update. Declared before Full, so that the
+        ' shared value still reads back as Full in the sync call's query string.
+        None = 0
         ''' <summary>Full update</summary>
         Full = 0
 
@@ -76,6 +83,130 @@ Public Class DataEnums
         ''' can be combined.
         ''' </summary>
         All = 7
+        ''' <summary>
+        ''' Add 8 to All: the list update also runs every row's after-update process code.
+        ''' </summary>
+        UpdateListProcessUserCode = 15
+        UpdateListWithProcessUserCode = UpdateListProcessUserCode
+        AfterUpdateProcessUserCode = UpdateListProcessUserCode
+        ' Callers' spellings of single states and pairs: Insert Or Update Or Delete, Save Or Delete
+        ' and the like combine them; DL_Delete sends the diary deletions before the other saves;
+        ' UpdateChangesOnly saves the changed ledger entries and collects no new ones.
+        Insert = Added
+        Create = Added
+        Delete = Deleted
+        DL_Delete = Deleted
+        UpdateChangesOnly = Modified
+        AddModify = Modified Or Added
+        ' Callers' spellings of None: no row is sent. The exam session adds ValidateAfterList,
+        ' UpdateAfterValidate (All) and CommitUpdates, which must come to All for the ledger's
+        ' full save; ValidateList checks the event's delegate changes before they are saved; Read
+        ' re-reads a tab and writes nothing.
+        ValidateAfterList = None
+        ValidateList = None
+        CommitUpdates = None
+        Read = None
+        ' Callers' spellings of All: the list's default save, every pending change is sent.
+        ActGeneral = All
+        ActiveObjects = All
+        ActivityPlanYearUpdate = All
+        AddAndUpdateChanges = All
+        AddModDel = All
+        AddModif_AddModifContainer_AddModifRemove_HardDelete = All
+        AddModifyDelete = All
+        AddOrRestoreNewOrDeleted = All
+        AfterUpdate = All
+        AllAction = All
+        AllActions = All
+        AllChanges = All
+        AllFlagged = All
+        AllItems = All
+        AllModified = All
+        AllModifyActions = All
+        AllObjects = All
+        Any = All
+        AppState = All
+        AsRequired = All
+        AttendanceSilentUpdateNoChildUpdate = All
+        Auto = All
+        AutoDetect = All
+        AutoSave = All
+        AutosaveRecord = All
+        CanUpdate = All
+        CascadeUpdateCall = All
+        Clean = All
+        ClientSave = All
+        Commit_Modifications = All
+        CorrectObjectState = All
+        CreateUpdateOrDelete = All
+        DataChangeUpdateListState = All
+        [Default] = All
+        DefaultAction = All
+        DefaultEnum = All
+        DL_Save = All
+        Idle = All
+        IncludeAllEdited = All
+        Insert_Update_and_Delete = All
+        InsertUpdateDelete = All
+        IsAddedOrModifiedOrDeleted = All
+        IsAddOrModOrDel = All
+        LeaveAll = All
+        LeaveDeleted = All
+        ListFetchAfterUpdate = All
+        ModifiedandChildren = All
+        NotSet = All
+        ObjectStateActionAll = All
+        OK = All
+        ParentItemComparison = All
+        Persist = All
+        Prepare = All
+        ProcessAllUpdates = All
+        ProgressAll = All
+        RefreshCurrentListState = All
+        RefreshListState = All
+        Save = All
+        SaveAll = All
+        SaveChanges = All
+        SaveDataAndUpdateListItem = All
+        SaveDescendantState = All
+        State_ClearSelection = All
+        StateAction_ModifiedAdded = All
+        StateApproveUpdate = All
+        StateGet = All
+        StatePut = All
+        StateRestore = All
+        StateSave = All
+        Sync = All
+        Synchronise = All
+        Synchronised = All
+        SystemOrUserModified = All
+        Undefined = All
+        UodateAndAccept = All
+        Update = All
+        UpdateAcademicYearNo = All
+        UpdateAfterValidate = All
+        UpdateAll = All
+        UpdateAllChanges = All
+        UpdateAllDirty = All
+        UpdateChildren = All
+        UpdateDelete = All
+        Updated = All
+        UpdateDescrambleButNoChildUpdate = All
+        UpdateIfRequired = All
+        UpdateList = All
+        UpdateListData = All
+        UpdateLoadedObjectLists = All
+        UpdateLocalRemote = All
+        UpdateModelAndClientAccessTable = All
+        UpdateNoChildCollectionCall = All
+        UpdateOnly = All
+        UpdateOrInsert = All
+        UpdateParent = All
+        UpdateRecord = All
+        UpdateToLocalAndServer = All
+        UseBaseModelState = All
+        UserDefault = All
+        UserUpdateAction = All
     End Enum
 
     Public Enum SetCurrentRecordEnum

@@ -12,11 +12,13 @@ Public Class ZendevioAuditModel
 
 #Region " Enumerations "
     ''' <summary>
-    ''' Values start at 1, so 0 never names a type. The Description text is only for display.
-    ''' ZendevioAuditType stores the number, so renumbering changes the meaning of records
-    ''' already serialized.
+    ''' Types start at 1; 0 is Unknown, the value of a type never set. The Description text is
+    ''' only for display. ZendevioAuditType stores the number, so renumbering changes the meaning
+    ''' of records already serialized.
     ''' </summary>
     Public Enum ZendevioAuditTypeEnum ' Custom Enum
+        <Description("Unknown")>
+        Unknown = 0
         <Description("Account Created")>
         AccountCreated = 1
         <Description("Login")>

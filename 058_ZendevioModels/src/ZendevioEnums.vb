@@ -32,6 +32,10 @@ Public Class ZendevioEnums
         Thumbnail = 8
         IncludeADandThumbnail = 11
         IncludeADandSQLDataandThumbnail = 15
+        ' Callers' spellings: All reads the complete contact; EmailSignIn looks a sign-in up in
+        ' the directory only, to find whether an account holds it.
+        All = IncludeADandSQLDataandThumbnail
+        EmailSignIn = ADData
     End Enum
 
     Public Enum GlobalSearchModelItemTypeEnum

@@ -429,7 +429,7 @@ Public Class MessageViewModel
         Return Await GetItemAsync(Me.Message, IncludeDependantsMask)
     End Function
 
-    Public Overloads Overrides Async Function GetItemAsync(ByVal ID As System.Guid, Optional ByVal IncludeDependantsMask As Integer = Nothing) As System.Threading.Tasks.Task(Of Tortenix.Core.ServerReplyContext)
+    Public Overloads Overrides Async Function GetItemAsync(ByVal ID As System.Guid, Optional ByVal IncludeDependantsMask As Integer = Nothing) As System.Threading.Tasks.Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
         ' Stored before the update check, so the mask is recorded even when no fetch follows.
         Me.IncludeDependantsMask = IncludeDependantsMask

@@ -152,7 +152,7 @@ Public Class MessageViewModelCollection
 
       ' The list is cleared and reloaded only when the reply succeeds and holds a model; otherwise
       ' existing rows are kept.
-      Await New MessageViewModel(ParentUpdateableViewModel:=Me, LoadingData:=True, ItemModel:=ServerReply.Model).InitialiseDataloadAsync()
+      Await New MessageViewModel(Me, True, ServerReply.Model).InitialiseDataloadAsync()
 
       ' Run this code here, if this ViewModel is not a List of Dependant children, otheriwse add to Parent MasterViewModel so it can be performed once the Parent Master ViewModel is loaded.
       If Not IsDependancyViewModel Then
@@ -290,7 +290,7 @@ Public Class MessageViewModelCollection
 
         For Each rowView As MessageModel In .ModelList
 
-          Await New MessageViewModel(ParentUpdateableViewModel:=Me, LoadingData:=True, ItemModel:=rowView).InitialiseDataloadAsync()
+          Await New MessageViewModel(Me, True, rowView).InitialiseDataloadAsync()
 
         Next
 
@@ -325,7 +325,7 @@ Public Class MessageViewModelCollection
 
       ' Check if found or not. If not make a new one.
       If RowViewModel Is Nothing Then
-        RowViewModel = New MessageViewModel(ParentUpdateableViewModel:=Me, LoadingData:=True, ItemModel:=RowView)
+        RowViewModel = New MessageViewModel(Me, True, RowView)
       Else
         RowViewModel.ItemModel = RowView
       End If
@@ -367,7 +367,7 @@ Public Class MessageViewModelCollection
 
       If RowViewModelList.Count > 0 Then
         ' All changed rows go in one call, so they succeed or fail together as one reply.
-        ServerReply = Await ProxyMessage.UpdateMessageListAsync(ModelList:=RowViewModelList)
+        ServerReply = Await ProxyMessage.UpdateMessageListAsync(RowViewModelList)
       End If
 
       ' Space after the Update of the List, performs any post user code updates.

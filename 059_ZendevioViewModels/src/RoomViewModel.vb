@@ -10,7 +10,7 @@ Partial Public Class RoomViewModel : Inherits ListModifyItemBaseViewModel
 
   Public ReadOnly Property RoomTypeEnums As IEnumerable(Of KeyValuePair(Of Models.RoomModel.RoomTypeEnum, String))
     Get
-      Dim lst As List(Of KeyValuePair(Of Models.RoomModel.RoomTypeEnum, String)) = GetEnumList(Of Models.RoomModel.RoomTypeEnum)()
+      Dim lst As List(Of KeyValuePair(Of Models.RoomModel.RoomTypeEnum, String)) = CoreFunctions.GetEnumList(Of Models.RoomModel.RoomTypeEnum)()
       ' The list is ordered by display text, not by enum value.
       Return lst.OrderBy(Function(x) x.Value)
     End Get

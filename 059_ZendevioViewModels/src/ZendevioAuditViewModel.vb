@@ -979,7 +979,7 @@ Public Class ZendevioAuditViewModel
     ''' Creates the item view model, optionally adding it to the parent collection's VmList, then
     ''' initialises it and builds its menu toolbar.
     ''' </summary>
-    Public Sub New(ParentCollection As ZendevioAuditViewModelCollection, Attach As Boolean, ItemModel As Tortenix.Core.IBaseModel, Optional LKViewModel As Tortenix.Core.ViewModels.ILKBaseViewModel = Nothing, Optional ComplexViewModel As Boolean = True)
+    Public Sub New(ParentCollection As ZendevioAuditViewModelCollection, Attach As Boolean, ItemModel As Tortenix.Xperios.Core.IBaseModel, Optional LKViewModel As Tortenix.Core.ViewModels.ILKBaseViewModel = Nothing, Optional ComplexViewModel As Boolean = True)
         MyBase.New()
         ' The parent collection and model are assigned first because the attach step,
         ' InitialiseViewModel and DefineMenuToolBar may read them.

@@ -998,7 +998,7 @@ Public Class ZendevioContactViewModel
     ''' VmList.Add call below goes through ParentCollection, so moving that call above this
     ''' assignment would fail.
     ''' </summary>
-    Public Sub New(ParentCollection As ZendevioContactViewModelCollection, Attach As Boolean, ItemModel As Tortenix.Core.IBaseModel, Optional LKViewModel As ILKBaseViewModel = Nothing, Optional ComplexViewModel As Boolean = True)
+    Public Sub New(ParentCollection As ZendevioContactViewModelCollection, Attach As Boolean, ItemModel As Tortenix.Xperios.Core.IBaseModel, Optional LKViewModel As ILKBaseViewModel = Nothing, Optional ComplexViewModel As Boolean = True)
         MyBase.ParentListCollection = ParentCollection
         ' The parameter itemModel differs from the ItemModel property only in case. Visual Basic
         ' names are case-insensitive, so the parameter hides the property here and this assigns

@@ -862,7 +862,7 @@ Public Class ZendevioContactViewModelCollection
       Return New ZendevioContactViewModel(Me, True, Nothing, Nothing, True)
    End Function
 
-   Public Overrides Sub CurrentListViewModelChanged(Value As ZendevioContactViewModel)
+   Public Overrides Async Function CurrentListViewModelChangedAsync(Value As ZendevioContactViewModel) As Task(Of Boolean)
       RaisePropertyChanged("ShowUserDetail")
       DisplayMode = DisplayModeEnum.ViewRecord
       ' Every selection change resets the mode to ViewRecord. The picture is fetched only when a
@@ -870,7 +870,8 @@ Public Class ZendevioContactViewModelCollection
       If Value IsNot Nothing Then
          GetThumbnailAsync.Forget
       End If
-   End Sub
+      Return Await MyBase.CurrentListViewModelChangedAsync(Value)
+   End Function
    Public Overrides Sub ModifiedChanged()
       RaisePropertyChanged("ShowSaveIcon")
    End Sub
@@ -883,7 +884,7 @@ Public Class ZendevioContactViewModelCollection
 
    Private m_ViewModelCommand As Object
 
-   Public ReadOnly Property ViewModelCommand As Windows.Input.ICommand
+   Public ReadOnly Property ViewModelCommand As System.Windows.Input.ICommand
       Get
          ' The command is created once, on first access, and reused. CanExecute is always True, so
          ' buttons are shown or hidden through the Show properties and never disabled.
@@ -893,7 +894,7 @@ Public Class ZendevioContactViewModelCollection
                   AddressOf ViewModelCommandExecute,
                   Function() ViewModelCommandCanExecute())
          End If
-         Return CType(m_ViewModelCommand, Windows.Input.ICommand)
+         Return CType(m_ViewModelCommand, System.Windows.Input.ICommand)
       End Get
    End Property
 

@@ -85,7 +85,7 @@ Public Class ZendevioDirectoryCommentViewModelCollection
     ''' <summary>
     ''' Gets the full records list (no children)
     ''' </summary>
-    Public Async Function GetListAsync(Offset As Integer, Take As Integer) As Task(Of Tortenix.Core.ServerReplyContext)
+    Public Async Function GetListAsync(Offset As Integer, Take As Integer) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
 
         Using dataProxy As New ZendevioDirectoryCommentProxy(Me.UseMaster)

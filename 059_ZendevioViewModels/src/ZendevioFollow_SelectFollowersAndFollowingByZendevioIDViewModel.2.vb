@@ -8,14 +8,8 @@ Imports Zendevio.Models
 ''' tooltip and, for Since, a formatted value. Every setter marks the row, and the parent list when
 ''' the row is attached, as modified.
 ''' </summary>
-Public Class ZendevioFollow_SelectFollowersAndFollowingByZendevioIDViewModel
+Partial Public Class ZendevioFollow_SelectFollowersAndFollowingByZendevioIDViewModel
 Inherits Tortenix.Core.ViewModels.ListItemBaseViewModel
-
-Public Overloads ReadOnly Property ParentCollection() As ZendevioFollow_SelectFollowersAndFollowingByZendevioIDViewModelCollection
-	Get
-		Return CType(ParentListCollection, ZendevioFollow_SelectFollowersAndFollowingByZendevioIDViewModelCollection)
-	End Get
-End Property
 
 Public Overloads Property ItemModel As Zendevio.Models.ZendevioFollow_SelectFollowersAndFollowingByZendevioIDModel
 	Get		
@@ -491,33 +485,6 @@ Public ReadOnly Property ParentContainerViewModel() As Tortenix.Core.ViewModels.
 	Get
 		If ParentCollection Is Nothing Then Return Nothing
 		Return ParentCollection.ParentContainerViewModel
-	End Get
-End Property
-
-Public Sub New(ParentCollection As ZendevioFollow_SelectFollowersAndFollowingByZendevioIDViewModelCollection, Attach As Boolean)
-	' In design mode no parent is stored and the row is never added to a list, so ParentCollection
-	' stays Nothing.
-	If Bootstrapper.IsDesignMode = False Then
-		ParentListCollection = ParentCollection
-		Me.Attached = Attach
-		' The row is added to the parent's VmList before InitialiseViewModel runs.
-		If (Attach = True) Then Me.ParentCollection.VmList.Add(Me)
-	End If
-	' ItemTypeDsc is assigned before initialisation runs.
-	ItemTypeDsc = "ZendevioFollow_SelectFollowersAndFollowingByZendevioIDs"
-	Call InitialiseViewModel()
-End Sub
-
-Public Shared ReadOnly Property ZendevioFollow_SelectFollowersAndFollowingByZendevioIDViewModel_DesignMode() As ZendevioFollow_SelectFollowersAndFollowingByZendevioIDViewModel
-	Get
-		' When this is built outside design mode, the constructor adds the row to the new
-		' collection's VmList.
-		Dim DesignVm As New ZendevioFollow_SelectFollowersAndFollowingByZendevioIDViewModel(New ZendevioFollow_SelectFollowersAndFollowingByZendevioIDViewModelCollection, True)
-		Dim DesignModel As New Zendevio.Models.ZendevioFollow_SelectFollowersAndFollowingByZendevioIDModel
-		' The model is left empty, so outside design mode the getters return that model's
-		' defaults.
-		DesignVm.ItemModelBase = DesignModel
-		Return DesignVm
 	End Get
 End Property
 

@@ -8,7 +8,7 @@ Imports Tortenix.Core.ViewModels
 ''' <summary>
 ''' One row of the followers and following list. Its parent collection creates it and attaches it.
 ''' </summary>
-Public Class ZendevioFollow_SelectFollowersAndFollowingByZendevioIDViewModel
+Partial Public Class ZendevioFollow_SelectFollowersAndFollowingByZendevioIDViewModel
 Inherits Tortenix.Core.ViewModels.ListItemBaseViewModel
 
 #Region "Common Initialisations"

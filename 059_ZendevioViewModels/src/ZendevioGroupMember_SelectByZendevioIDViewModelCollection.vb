@@ -44,7 +44,7 @@ Public Class ZendevioGroupMember_SelectByZendevioIDViewModelCollection
 #Region " Methods "
   Public Function Add(ZendevioGroupMember_SelectByZendevioIDModel As Models.ZendevioGroupMember_SelectByZendevioIDModel) As ZendevioGroupMember_SelectByZendevioIDViewModel
 
-    Return New ZendevioGroupMember_SelectByZendevioIDViewModel(Me, SuppressEvents:=True) With {.ItemModel = ZendevioGroupMember_SelectByZendevioIDModel}
+    Return New ZendevioGroupMember_SelectByZendevioIDViewModel(Me, True) With {.ItemModel = ZendevioGroupMember_SelectByZendevioIDModel}
   End Function
   Public Overrides Sub RefreshModifiedItem(ID As Guid)
 
@@ -68,7 +68,7 @@ Public Class ZendevioGroupMember_SelectByZendevioIDViewModelCollection
       For Each Item In ServerReply.ModelList
         ' Each member is awaited in turn, so members initialise one after another in the server's
         ' order.
-        Await New ZendevioGroupMember_SelectByZendevioIDViewModel(Me, SuppressEvents:=True) With {.ItemModel = Item} _
+        Await New ZendevioGroupMember_SelectByZendevioIDViewModel(Me, True) With {.ItemModel = Item} _
                     .InitialiseDataloadAsync
       Next
       RaisePropertyChanged(NameOf(vmList))

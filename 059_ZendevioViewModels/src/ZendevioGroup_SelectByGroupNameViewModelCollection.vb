@@ -86,7 +86,7 @@ Public Class ZendevioGroup_SelectByGroupNameViewModelCollection
         End If
         ' This runs whether or not the fetch succeeded, so after a failure the first of the
         ' old rows is selected again.
-        Me.RefreshCollectionList(Tortenix.Core.DataEnums.SetCurrentRecordEnum.SelectFirstElement)
+        Me.RefreshCollectionList(Tortenix.Xperios.Core.DataEnums.SetCurrentRecordEnum.SelectFirstElement)
     End Function
 End Class
 

@@ -106,7 +106,7 @@ Public Class ZendevioLikeViewModelCollection
 
         'Get the related ZendevioLikeModel Item
         Dim ServerReply As ServerModelReplyContext(Of ZendevioLikeModel) =
-            Await New ZendevioLikeProxy(UseMaster:=UseMaster).GetZendevioLikeAsync(ID:=ID)
+            Await New ZendevioLikeProxy(UseMaster).GetZendevioLikeAsync(ID)
 
         'Check if the reply was successful
         If ServerReply.Success AndAlso ServerReply.Model IsNot Nothing Then
@@ -156,7 +156,7 @@ Public Class ZendevioLikeViewModelCollection
         Dim ServerReply As ServerModelListReplyContext(Of ZendevioLikeModel)
 
         'Wrap the propbase call in a Using statement to avoid memory leaks
-        Using BaseProxy = New ZendevioLikeProxy(UseMaster:=UseMaster)
+        Using BaseProxy = New ZendevioLikeProxy(UseMaster)
 
             'Get the related ZendevioLikeModel Collection
             ServerReply = Await BaseProxy.GetZendevioLikeListAsync(False, Offset, Take)
@@ -183,7 +183,7 @@ Public Class ZendevioLikeViewModelCollection
         Dim ServerReply As ServerModelListReplyContext(Of ZendevioLikeModel)
 
         'Wrap the propbase call in a Using statement to avoid memory leaks
-        Using BaseProxy = New ZendevioLikeProxy(UseMaster:=UseMaster)
+        Using BaseProxy = New ZendevioLikeProxy(UseMaster)
 
             'Get the related ZendevioLikeModel Collection
             ServerReply = Await BaseProxy.GetZendevioLikeByZendevioPostAsync(ZendevioPost:=ZendevioPost)
@@ -218,7 +218,7 @@ Public Class ZendevioLikeViewModelCollection
         Dim ServerReply As ServerModelListReplyContext(Of ZendevioLikeModel)
 
         'Wrap the propbase call in a Using statement to avoid memory leaks
-        Using BaseProxy = New ZendevioLikeProxy(UseMaster:=UseMaster)
+        Using BaseProxy = New ZendevioLikeProxy(UseMaster)
 
             'Get the related ZendevioLikeModel Collection
             ServerReply = Await BaseProxy.GetZendevioLikeByZendevioIDAsync(ZendevioID:=ZendevioID)
@@ -347,7 +347,7 @@ Public Class ZendevioLikeViewModelCollection
         Dim ServerReply As New ServerReplyContext()
 
         'Get the models of the ViewModels whose ObjectState requires an update
-        Dim ZendevioLikeProxy As New ZendevioLikeProxy(UseMaster:=UseMaster)
+        Dim ZendevioLikeProxy As New ZendevioLikeProxy(UseMaster)
         ' The same IsUpdateRequired filter is applied again after saving to accept changes and
         ' drop deleted items, so both steps always cover the same set of view models for a
         ' given ObjectStateAction.

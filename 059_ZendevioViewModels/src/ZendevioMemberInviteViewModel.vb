@@ -805,11 +805,11 @@ Partial Public Class ZendevioMemberInviteViewModel
 
 #Region "    Save Data Functions"
 
-    Public Overrides Async Function SaveDataAsync() As Task(Of Tortenix.Core.ServerReplyContext)
+    Public Overrides Async Function SaveDataAsync() As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         ' Each step runs only if the one before succeeded, and the reply returned is the first
         ' failing one. Modified is cleared only when the before hook, the proxy update and the
         ' after hook all succeed.
-        Dim SRC As Tortenix.Core.ServerReplyContext = Await Me.BeforeUpdateUserCodeAsync()
+        Dim SRC As Tortenix.Xperios.Core.ServerReplyContext = Await Me.BeforeUpdateUserCodeAsync()
         If SRC.Success = True Then
             SRC = Await New Zendevio.DataProxy.ZendevioMemberInviteProxy(Me.UseMaster).UpdateZendevioMemberInviteAsync(Me.ItemModel)
             If SRC.Success = True Then

@@ -73,9 +73,9 @@ Public Class ZendevioMemberInviteViewModelCollection
   ''' Update the record list for the current record
   ''' </summary>
   ''' <remarks></remarks>
-  Public Async Function UpdateListAsync(Optional ObjectStateAction As Tortenix.Core.DataEnums.ObjectStateActionEnum = Tortenix.Core.DataEnums.ObjectStateActionEnum.Update) As Task(Of Tortenix.Core.ServerReplyContext)
+  Public Async Function UpdateListAsync(Optional ObjectStateAction As Tortenix.Xperios.Core.DataEnums.ObjectStateActionEnum = Tortenix.Xperios.Core.DataEnums.ObjectStateActionEnum.Update) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
-    Dim oServerReply As New Tortenix.Core.ServerReplyContext()
+    Dim oServerReply As New Tortenix.Xperios.Core.ServerReplyContext()
 
     ' The proxy is disposed only after every awaited step inside this block has finished.
     Using oZendevioMemberInviteProxy As New Zendevio.DataProxy.ZendevioMemberInviteProxy(Me.UseMaster)
@@ -83,7 +83,7 @@ Public Class ZendevioMemberInviteViewModelCollection
       'Update list
       Dim oZendevioMemberInviteList As List(Of Zendevio.Models.ZendevioMemberInviteModel) = Me.VmList.Where(Function(x As ZendevioMemberInviteViewModel) x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.IsUpdateRequired(ObjectStateAction)).Select(Function(ZendevioMemberInviteViewModel As ZendevioMemberInviteViewModel) ZendevioMemberInviteViewModel.ItemModel).ToList
       If oZendevioMemberInviteList.Count > 0 Then
-        Dim UpdateZendevioMemberInviteListAsync As Task(Of Tortenix.Core.ServerReplyContext) = oZendevioMemberInviteProxy.UpdateZendevioMemberInviteListAsync(oZendevioMemberInviteList)
+        Dim UpdateZendevioMemberInviteListAsync As Task(Of Tortenix.Xperios.Core.ServerReplyContext) = oZendevioMemberInviteProxy.UpdateZendevioMemberInviteListAsync(oZendevioMemberInviteList)
 
         oServerReply = Await UpdateZendevioMemberInviteListAsync
       End If
@@ -137,7 +137,7 @@ Public Class ZendevioMemberInviteViewModelCollection
 
           ' ObjectState is read after AcceptAllChanges, so whether a deleted item is removed
           ' depends on the state that call leaves behind.
-          If ZendevioMemberInviteViewModel.ItemModel.ObjectState = Tortenix.Core.DataEnums.ObjectStateEnum.Deleted Then
+          If ZendevioMemberInviteViewModel.ItemModel.ObjectState = Tortenix.Xperios.Core.DataEnums.ObjectStateEnum.Deleted Then
             Me.VmList.Remove(ZendevioMemberInviteViewModel)
           End If
         Next
@@ -168,9 +168,9 @@ Public Class ZendevioMemberInviteViewModelCollection
   ''' <param name="ID">The ID of the ZendevioMemberInviteViewModel record to retreive from the database</param>
   ''' <returns>ServerModelReplyContext(Of Zendevio.Models.ZendevioMemberInviteModel)</returns>
   ''' <remarks></remarks>
-  Public Async Function GetItemAsync(ByVal ID As Guid) As Task(Of Tortenix.Core.ServerReplyContext)
+  Public Async Function GetItemAsync(ByVal ID As Guid) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
-    Dim oZendevioMemberInviteReply As Tortenix.Core.ServerModelReplyContext(Of Zendevio.Models.ZendevioMemberInviteModel)
+    Dim oZendevioMemberInviteReply As Tortenix.Xperios.Core.ServerModelReplyContext(Of Zendevio.Models.ZendevioMemberInviteModel)
 
     Using oZendevioMemberInviteProxy As New Zendevio.DataProxy.ZendevioMemberInviteProxy(Me.UseMaster)
 
@@ -193,7 +193,7 @@ Public Class ZendevioMemberInviteViewModelCollection
         End If
 
         ' SetToNewItem is applied after the list has been rebuilt.
-        Me.RefreshCollectionList(Tortenix.Core.DataEnums.SetCurrentRecordEnum.SetToNewItem)
+        Me.RefreshCollectionList(Tortenix.Xperios.Core.DataEnums.SetCurrentRecordEnum.SetToNewItem)
 
         Me.RaisePropertyChanged(NameOf(Me.vmList))
         Me.RaisePropertyChanged(NameOf(Me.vmFilteredList))
@@ -214,9 +214,9 @@ Public Class ZendevioMemberInviteViewModelCollection
   ''' <param name="Take">The maximum number of rows to load</param>
   ''' <returns>Tortenix.ServerReplyContext</returns>
   ''' <remarks></remarks>
-  Public Async Function GetListAsync(ByVal Offset As Integer, ByVal Take As Integer) As Task(Of Tortenix.Core.ServerReplyContext)
+  Public Async Function GetListAsync(ByVal Offset As Integer, ByVal Take As Integer) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
-    Dim oReply As Tortenix.Core.ServerModelListReplyContext(Of Zendevio.Models.ZendevioMemberInviteModel)
+    Dim oReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Zendevio.Models.ZendevioMemberInviteModel)
 
     Using oZendevioMemberInviteProxy As New Zendevio.DataProxy.ZendevioMemberInviteProxy(Me.UseMaster)
       oReply = Await oZendevioMemberInviteProxy.GetZendevioMemberInviteListAsync(False, Offset, Take)
@@ -236,9 +236,9 @@ Public Class ZendevioMemberInviteViewModelCollection
   ''' <summary>
   ''' Return a list of ZendevioMemberInvites for the specified ZendevioGroup
   ''' </summary>
-  Public Async Function GetItemsByZendevioGroupAsync(ZendevioGroup As Guid) As Task(Of Tortenix.Core.ServerModelListReplyContext(Of Zendevio.Models.ZendevioMemberInviteModel))
+  Public Async Function GetItemsByZendevioGroupAsync(ZendevioGroup As Guid) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of Zendevio.Models.ZendevioMemberInviteModel))
 
-    Dim oZendevioMemberInviteReply As Tortenix.Core.ServerModelListReplyContext(Of Zendevio.Models.ZendevioMemberInviteModel)
+    Dim oZendevioMemberInviteReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Zendevio.Models.ZendevioMemberInviteModel)
 
     Using oZendevioMemberInviteProxy As New Zendevio.DataProxy.ZendevioMemberInviteProxy(Me.UseMaster)
 
@@ -262,9 +262,9 @@ Public Class ZendevioMemberInviteViewModelCollection
   ''' <summary>
   ''' Return a list of ZendevioMemberInvites for the current ZendevioMember
   ''' </summary>
-  Public Async Function GetItemsByZendevioIDAsync(ZendevioID As Guid) As Task(Of Tortenix.Core.ServerModelListReplyContext(Of Zendevio.Models.ZendevioMemberInviteModel))
+  Public Async Function GetItemsByZendevioIDAsync(ZendevioID As Guid) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of Zendevio.Models.ZendevioMemberInviteModel))
 
-    Dim oZendevioMemberInviteReply As Tortenix.Core.ServerModelListReplyContext(Of Zendevio.Models.ZendevioMemberInviteModel)
+    Dim oZendevioMemberInviteReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Zendevio.Models.ZendevioMemberInviteModel)
 
     Using oZendevioMemberInviteProxy As New Zendevio.DataProxy.ZendevioMemberInviteProxy(Me.UseMaster)
 
@@ -288,9 +288,9 @@ Public Class ZendevioMemberInviteViewModelCollection
   ''' <summary>
   ''' Return a list of ZendevioMemberInvites for the current ZendevioMember
   ''' </summary>
-  Public Async Function GetItemsByInvitedByZendevioIDAsync(InvitedByZendevioID As Guid) As Task(Of Tortenix.Core.ServerModelListReplyContext(Of Zendevio.Models.ZendevioMemberInviteModel))
+  Public Async Function GetItemsByInvitedByZendevioIDAsync(InvitedByZendevioID As Guid) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of Zendevio.Models.ZendevioMemberInviteModel))
 
-    Dim oZendevioMemberInviteReply As Tortenix.Core.ServerModelListReplyContext(Of Zendevio.Models.ZendevioMemberInviteModel)
+    Dim oZendevioMemberInviteReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Zendevio.Models.ZendevioMemberInviteModel)
 
     Using oZendevioMemberInviteProxy As New Zendevio.DataProxy.ZendevioMemberInviteProxy(Me.UseMaster)
 
@@ -315,9 +315,9 @@ Public Class ZendevioMemberInviteViewModelCollection
   ''' <summary>
   ''' Return a list of ZendevioMemberInvites for the current ZendevioMember
   ''' </summary>
-  Public Async Function GetItemsByZendevioIDInviteStatusAsync(ZendevioID As Guid, InviteStatus As String) As Task(Of Tortenix.Core.ServerModelListReplyContext(Of Zendevio.Models.ZendevioMemberInviteModel))
+  Public Async Function GetItemsByZendevioIDInviteStatusAsync(ZendevioID As Guid, InviteStatus As String) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of Zendevio.Models.ZendevioMemberInviteModel))
 
-    Dim oZendevioMemberInviteReply As Tortenix.Core.ServerModelListReplyContext(Of Zendevio.Models.ZendevioMemberInviteModel)
+    Dim oZendevioMemberInviteReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Zendevio.Models.ZendevioMemberInviteModel)
 
     Using oZendevioMemberInviteProxy As New Zendevio.DataProxy.ZendevioMemberInviteProxy(Me.UseMaster)
 
@@ -345,7 +345,7 @@ Public Class ZendevioMemberInviteViewModelCollection
   ''' <summary>
   ''' Load the collection from the list in the server reply
   ''' </summary>
-  Private Async Function LoadListAsync(ServerReply As Tortenix.Core.ServerModelListReplyContext(Of Zendevio.Models.ZendevioMemberInviteModel), Optional ClearList As Boolean = True) As Task
+  Private Async Function LoadListAsync(ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Zendevio.Models.ZendevioMemberInviteModel), Optional ClearList As Boolean = True) As Task
 
     ' On a failed reply the list is left as it was, but the refresh at the end still runs.
     If ServerReply.Success Then
@@ -365,7 +365,7 @@ Public Class ZendevioMemberInviteViewModelCollection
 
     End If
 
-    Me.RefreshCollectionList(Tortenix.Core.DataEnums.SetCurrentRecordEnum.SetToNewItem)
+    Me.RefreshCollectionList(Tortenix.Xperios.Core.DataEnums.SetCurrentRecordEnum.SetToNewItem)
 
   End Function
 
@@ -393,7 +393,7 @@ Public Class ZendevioMemberInviteViewModelCollection
       Await oZendevioMemberInviteViewModel.GetLinkedTablesAsync()
     Next
 
-    Me.RefreshCollectionList(Tortenix.Core.DataEnums.SetCurrentRecordEnum.SetToNewItem)
+    Me.RefreshCollectionList(Tortenix.Xperios.Core.DataEnums.SetCurrentRecordEnum.SetToNewItem)
 
   End Function
 

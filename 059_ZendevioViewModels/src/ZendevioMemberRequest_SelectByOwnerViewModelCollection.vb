@@ -40,7 +40,7 @@ Public Class ZendevioMemberRequest_SelectByOwnerViewModelCollection
     Public Async Function GetItemsAsync(ZendevioID As Guid) As Task(Of ServerModelListReplyContext(Of ZendevioMemberRequest_SelectByOwnerModel))
         Dim retVal = Await (New ZendevioMemberRequestProxy(Me.UseMaster)).SelectByOwnerAsync(ZendevioID)
 
-        Call Await Me.LoadListAsync(retVal)
+        Await Me.LoadListAsync(retVal)
 
         ' The raw reply is returned so the caller can check Success itself.
         Return retVal
@@ -55,7 +55,7 @@ Public Class ZendevioMemberRequest_SelectByOwnerViewModelCollection
             For Each ZendevioMemberRequest_SelectByOwnerModel In ServerReply.ModelList
                 ' Each item's data load is awaited before the next item starts, so items load one
                 ' at a time in server order.
-                Call Await (New ZendevioMemberRequest_SelectByOwnerViewModel(Me, True) With {.ItemModel = ZendevioMemberRequest_SelectByOwnerModel}).InitialiseDataloadAsync
+                Await (New ZendevioMemberRequest_SelectByOwnerViewModel(Me, True) With {.ItemModel = ZendevioMemberRequest_SelectByOwnerModel}).InitialiseDataloadAsync
             Next
             Call Me.RaisePropertyChanged("vmList")
         End If

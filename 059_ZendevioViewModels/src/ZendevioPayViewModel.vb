@@ -995,7 +995,7 @@ Partial Public Class ZendevioPayViewModel
     ''' ItemModel may be Nothing, as the design-mode factory shows. Getters then fall back to
     ''' empty values and setters do nothing.
     ''' </summary>
-    Public Sub New(ByVal ParentCollection As ZendevioPayViewModelCollection, ByVal Attach As Boolean, ByVal ItemModel As Tortenix.Core.IBaseModel, Optional ByVal LKViewModel As Tortenix.Core.ViewModels.ILKBaseViewModel = Nothing, Optional ByVal ComplexViewModel As Boolean = True)
+    Public Sub New(ByVal ParentCollection As ZendevioPayViewModelCollection, ByVal Attach As Boolean, ByVal ItemModel As Tortenix.Xperios.Core.IBaseModel, Optional ByVal LKViewModel As Tortenix.Core.ViewModels.ILKBaseViewModel = Nothing, Optional ByVal ComplexViewModel As Boolean = True)
         MyBase.New
         Me.ParentListCollection = ParentCollection
         Me.ItemModelBase = ItemModel

@@ -50,8 +50,8 @@ Public Class ZendevioPayViewModelCollection
 
 #Region " Data Methods "
 
-  Public Async Function GetItemAsync(ByVal ID As Guid) As Task(Of Tortenix.Core.ServerReplyContext)
-    Dim ServerReply As Tortenix.Core.ServerModelReplyContext(Of Zendevio.Models.ZendevioPayModel) = Await (New Zendevio.DataProxy.ZendevioPayProxy(UseMaster)).GetZendevioPayAsync(ID)
+  Public Async Function GetItemAsync(ByVal ID As Guid) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
+    Dim ServerReply As Tortenix.Xperios.Core.ServerModelReplyContext(Of Zendevio.Models.ZendevioPayModel) = Await (New Zendevio.DataProxy.ZendevioPayProxy(UseMaster)).GetZendevioPayAsync(ID)
 
     ' On failure or an empty model the existing list is left untouched and the reply is passed
     ' back.
@@ -64,7 +64,7 @@ Public Class ZendevioPayViewModelCollection
         LookupsLoaded = Await LoadLookupsAsync()
       End If
 
-      Me.RefreshCollectionList(Tortenix.Core.DataEnums.SetCurrentRecordEnum.FirstItem)
+      Me.RefreshCollectionList(Tortenix.Xperios.Core.DataEnums.SetCurrentRecordEnum.FirstItem)
       RaisePropertyChanged("vmList")
       RaisePropertyChanged("vmFilteredList")
     End If
@@ -80,9 +80,9 @@ Public Class ZendevioPayViewModelCollection
   ''' <summary>
   ''' Retrieves a list of items from the database
 	''' </summary>
-  Public Async Function GetListAsync(ByVal Offset As Integer, Take As Integer) As Task(Of Tortenix.Core.ServerReplyContext)
+  Public Async Function GetListAsync(ByVal Offset As Integer, Take As Integer) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
-		Dim ServerReply As Tortenix.Core.ServerModelListReplyContext(Of Zendevio.Models.ZendevioPayModel)
+		Dim ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Zendevio.Models.ZendevioPayModel)
 		Using Proxy As New Zendevio.DataProxy.ZendevioPayProxy(Me.UseMaster)
 			ServerReply = Await Proxy.GetZendevioPayListAsync(False, Offset, Take)
 
@@ -101,9 +101,9 @@ Public Class ZendevioPayViewModelCollection
   ''' </summary>
   ''' <param name="ZendevioID">The Zendevio id key used to fetch items from the server</param>
   ''' <remarks></remarks>
-  Public Async Function GetItemsByZendevioIDAsync(ByVal ZendevioID As Guid) As Task(Of Tortenix.Core.ServerModelListReplyContext(Of Zendevio.Models.ZendevioPayModel))
+  Public Async Function GetItemsByZendevioIDAsync(ByVal ZendevioID As Guid) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of Zendevio.Models.ZendevioPayModel))
 
-    Dim ServerReply As Tortenix.Core.ServerModelListReplyContext(Of Zendevio.Models.ZendevioPayModel) = Await (New Zendevio.DataProxy.ZendevioPayProxy(UseMaster)).GetZendevioPayByZendevioIDAsync(ZendevioID)
+    Dim ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Zendevio.Models.ZendevioPayModel) = Await (New Zendevio.DataProxy.ZendevioPayProxy(UseMaster)).GetZendevioPayByZendevioIDAsync(ZendevioID)
     Await LoadListAsync(ServerReply)
     If Not Me.IsDependancyViewModel Then
       LookupsLoaded = Await LoadLookupsAsync()
@@ -112,7 +112,7 @@ Public Class ZendevioPayViewModelCollection
 
   End Function
 
-  Private Async Function LoadListAsync(ByVal ServerReply As Tortenix.Core.ServerModelListReplyContext(Of Zendevio.Models.ZendevioPayModel), Optional ByVal ClearList As Boolean = True) As Task
+  Private Async Function LoadListAsync(ByVal ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Zendevio.Models.ZendevioPayModel), Optional ByVal ClearList As Boolean = True) As Task
 
     If ServerReply.Success Then
       If ClearList Then
@@ -127,7 +127,7 @@ Public Class ZendevioPayViewModelCollection
     End If
     ' The current record is reset to the first item even when the reply failed, leaving the old
     ' contents in place.
-    Me.RefreshCollectionList(Tortenix.Core.DataEnums.SetCurrentRecordEnum.FirstItem)
+    Me.RefreshCollectionList(Tortenix.Xperios.Core.DataEnums.SetCurrentRecordEnum.FirstItem)
 
   End Function
 
@@ -147,13 +147,13 @@ Public Class ZendevioPayViewModelCollection
       Await (ZendevioPayViewModel.GetLinkedTablesAsync)
     Next
 
-    Me.RefreshCollectionList(Tortenix.Core.DataEnums.SetCurrentRecordEnum.FirstItem)
+    Me.RefreshCollectionList(Tortenix.Xperios.Core.DataEnums.SetCurrentRecordEnum.FirstItem)
 
   End Function
 
-  Public Async Function UpdateListAsync(Optional ByVal ObjectStateAction As Tortenix.Core.DataEnums.ObjectStateActionEnum = Tortenix.Core.DataEnums.ObjectStateActionEnum.AllItems) As Task(Of Tortenix.Core.ServerReplyContext)
+  Public Async Function UpdateListAsync(Optional ByVal ObjectStateAction As Tortenix.Xperios.Core.DataEnums.ObjectStateActionEnum = Tortenix.Xperios.Core.DataEnums.ObjectStateActionEnum.AllItems) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
-    Dim ServerReply As New Tortenix.Core.ServerReplyContext
+    Dim ServerReply As New Tortenix.Xperios.Core.ServerReplyContext
     Dim Proxy As New Zendevio.DataProxy.ZendevioPayProxy(UseMaster)
 
     Dim ItemModelList = (From ZendevioPayViewModel In Me.VmList Where ZendevioPayViewModel.ItemModelBase IsNot Nothing AndAlso ZendevioPayViewModel.ItemModelBase.IsUpdateRequired(ObjectStateAction) Select ZendevioPayViewModel.ItemModel).ToList
@@ -193,7 +193,7 @@ Public Class ZendevioPayViewModelCollection
       ZendevioPayViewModel.ItemModel.AcceptAllChanges()
       ' Deleted entries are dropped from the list only after their changes have been accepted as
       ' saved.
-      If ZendevioPayViewModel.ItemModel.ObjectState = Tortenix.Core.DataEnums.ObjectStateEnum.Deleted Then
+      If ZendevioPayViewModel.ItemModel.ObjectState = Tortenix.Xperios.Core.DataEnums.ObjectStateEnum.Deleted Then
         Me.VmList.Remove(ZendevioPayViewModel)
       End If
     Next

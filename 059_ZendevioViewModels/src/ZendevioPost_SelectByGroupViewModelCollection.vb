@@ -76,7 +76,7 @@ Public Class ZendevioPost_SelectByGroupViewModelCollection
         Await LoadListAsync(ServerReply)
 
         ' The reply is returned even on failure so the caller can check Success.
-        GetItemsAsync = ServerReply
+        Return ServerReply
 
     End Function   '   GetItemsAsync
 
@@ -103,7 +103,7 @@ Public Class ZendevioPost_SelectByGroupViewModelCollection
 
         ' Runs whether or not the call succeeded, so the current record is reset to null if it is
         ' no longer in the list.
-        Me.RefreshCollectionList(Tortenix.Core.DataEnums.SetCurrentRecordEnum.SetNullIfMissing)
+        Me.RefreshCollectionList(Tortenix.Xperios.Core.DataEnums.SetCurrentRecordEnum.SetNullIfMissing)
 
     End Function   '   LoadList
 

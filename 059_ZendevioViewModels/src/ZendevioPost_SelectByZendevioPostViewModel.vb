@@ -466,7 +466,7 @@ Public Class ZendevioPost_SelectByZendevioPostViewModel
     ''' Gets and sets the MediaHeaders property for the current item
     ''' Property is limited to a length of 10000
     '''</summary>
-    <VSEditor(MaxLength:=10000)>
+    <VSEditor("", "MediaHeaders", MaxLength:=10000)>
     Public Property MediaHeaders As String
         Get
             If Bootstrapper.IsDesignMode Then
@@ -548,7 +548,7 @@ Public Class ZendevioPost_SelectByZendevioPostViewModel
     '''<summary>
     ''' Gets and sets the MemberRole property for the current item
     '''</summary>
-    <VSEditor()>
+    <VSEditor("tblZendevioGroupMember", "MemberRole")>
     Public Property MemberRole As Int32
         Get
             If Bootstrapper.IsDesignMode Then
@@ -908,7 +908,7 @@ Public Class ZendevioPost_SelectByZendevioPostViewModel
     ''' Gets and sets the PostLiked property for the current item
     ''' Property is limited to a length of 1
     '''</summary>
-    <VSEditor(MaxLength:=1)>
+    <VSEditor("", "PostLiked", MaxLength:=1)>
     Public Property PostLiked As String
         Get
             If Bootstrapper.IsDesignMode Then
@@ -1064,7 +1064,7 @@ Public Class ZendevioPost_SelectByZendevioPostViewModel
     ''' Gets and sets the PostOrReply property for the current item
     ''' Property is limited to a length of 1
     '''</summary>
-    <VSEditor(MaxLength:=1)>
+    <VSEditor("", "PostOrReply", MaxLength:=1)>
     Public Property PostOrReply As String
         Get
             If Bootstrapper.IsDesignMode Then

@@ -44,7 +44,7 @@ Public Class ZendevioPost_SelectSummaryByGroupViewModel
         End Get
     End Property
 
-    <VSEditorAttribute("tblZendevioPost", "PostDateTime")>
+    <VSEditor("tblZendevioPost", "PostDateTime")>
     Public Property PostDateTime() As DateTime
         Get
             Dim PostDateTime_return As DateTime
@@ -133,7 +133,7 @@ Public Class ZendevioPost_SelectSummaryByGroupViewModel
         End Get
     End Property
 
-    <VSEditorAttribute("tblZendevioPost", "ZendevioPost")>
+    <VSEditor("tblZendevioPost", "ZendevioPost")>
     Public Property ZendevioPost() As Guid
         Get
             Dim ZendevioPost_return As Guid
@@ -209,7 +209,7 @@ Public Class ZendevioPost_SelectSummaryByGroupViewModel
     ''' <summary>
     ''' The 100-character limit comes from the attribute; this setter does not check length.
     ''' </summary>
-    <VSEditorAttribute("tblZendevioPost", "ZendevioPostName", MaxLength:=100)>
+    <VSEditor("tblZendevioPost", "ZendevioPostName", MaxLength:=100)>
     Public Property ZendevioPostName() As String
         Get
             Dim ZendevioPostName_return As String
