@@ -15,6 +15,33 @@ Public Class Connection
         Excel = 6
         Cloud = 7
         None = 8
+        ' Names that the Insight designer (046) uses for the same kinds.
+        SQL = SQLServer
+        SQLAccessServer = SQLServer
+        TortenixEnterprise = SQLServer
+        DMO = SQLServer
+        SQLQuery = SQLServer
+        ExternalFile = SQLServer
+        insightrecord = SQLServer
+        insightonlinetransaction = SQLServer
+        insightqueryprofile = SQLServer
+        Access = AccessDatabase
+        MSAccess = AccessDatabase
+        MicrosoftEmbedded = AccessDatabase
+        SQLCE = AccessDatabase
+        ODBC = AccessDatabase
+        Label = AccessDatabase
+        Text = DelimitedFile
+        TextFile = DelimitedFile
+        FlatFile = DelimitedFile
+        MkViewer = DelimitedFile
+        avRecord = DelimitedFile
+        ExcelFile = Excel
+        SimplifiedExcel = Excel
+        CoreDynamic = Excel
+        Description = Excel
+        avinfo = Excel
+        Insight = None
     End Enum
 
     Private m_ConnectionID As String
@@ -269,6 +296,8 @@ Public Class Connection
                         Case "sqlserver" : Me.ConnectionType = ConnectionTypeEnum.SQLServer
                         Case "delimitedfile" : Me.ConnectionType = ConnectionTypeEnum.DelimitedFile
                         Case "excel" : Me.ConnectionType = ConnectionTypeEnum.Excel
+                        ' ToString may write any of a kind's names (see the enum), so the others read back too.
+                        Case Else : [Enum].TryParse(Reader.Value, True, Me.ConnectionType)
                     End Select
                 Case "filename" : Me.FileName = Reader.Value
                 Case "excelsheet" : Me.ExcelSheet = CByte(Reader.Value)

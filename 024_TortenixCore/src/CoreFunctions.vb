@@ -5,6 +5,15 @@ Public Class CoreFunctions
   ''' <param name="PasswordLength"></param>
   ''' <returns>string</returns>
   ''' <remarks></remarks>
+  ''' <summary>
+  ''' Typed form of IIf: returns TruePart when Condition holds, else FalsePart. Both parts are
+  ''' evaluated before the call.
+  ''' </summary>
+  Public Shared Function IIf(Of T)(Condition As Boolean, TruePart As T, FalsePart As T) As T
+    If Condition Then Return TruePart
+    Return FalsePart
+  End Function
+
   Public Shared Function GeneratePassword(Optional PasswordLength As Integer = 8) As String
     Dim builder As New System.Text.StringBuilder()
     Dim uppercase As String = "ABCDEFGHJKLMNPRSTWXYZ"

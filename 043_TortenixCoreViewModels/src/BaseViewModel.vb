@@ -75,6 +75,25 @@ Partial Public Class BaseViewModel
         Return ""
     End Function
 
+    ''' <summary>
+    ''' A form's width and height as a view model asks for them; 0 leaves the form's own size.
+    ''' </summary>
+    Public Overridable Function UserGetFormWidth() As Integer
+        Return 0
+    End Function
+    Public Overridable Function UserGetFormHeight() As Integer
+        Return 0
+    End Function
+
+    ''' <summary>
+    ''' True in the designer, before a bootstrapper has started.
+    ''' </summary>
+    Public ReadOnly Property IsDesignMode As Boolean
+        Get
+            Return Bootstrapper.IsDesignMode
+        End Get
+    End Property
+
     Protected Overridable Sub BubbleUpMessage(ViewModelMessage As Integer, ViewModel As IBaseViewModel)
 
     End Sub

@@ -8,7 +8,7 @@ Public Class DisplayPanelCollectionViewModel
     Inherits BaseViewModel
 
 
-    Private Property DisplayPanels As New List(Of DisplayPanelViewModel)
+    Public Property DisplayPanels As New List(Of DisplayPanelViewModel)
     Private m_SelectedPanel As Integer
 
     Public ReadOnly Property CurrentDisplayPanel As Object

@@ -442,6 +442,17 @@ Public Class ListBaseViewModelCollection(Of T As {Class, IListItemBaseViewModel}
     ''' </summary>
     Public Property ParentUpdateableViewModel As IUpdateableViewModel Implements IListBaseViewCollection.ParentUpdateableViewModel
     Public Property ParentContainerViewModel As IContainerViewModel Implements IListBaseViewCollection.ParentContainerViewModel
+    ''' <summary>
+    ''' V5's name of ParentUpdateableViewModel where that is a record card.
+    ''' </summary>
+    Public Property ParentRecordCardViewModel As IRecordCardBaseViewModel
+        Get
+            Return TryCast(ParentUpdateableViewModel, IRecordCardBaseViewModel)
+        End Get
+        Set(value As IRecordCardBaseViewModel)
+            ParentUpdateableViewModel = value
+        End Set
+    End Property
 
     Private Property IListBaseViewCollection_ParentViewModel As IUpdateableViewModel Implements IListBaseViewCollection.ParentViewModel
         Get
@@ -1142,7 +1153,13 @@ Public Class ListBaseViewModelCollection(Of T As {Class, IListItemBaseViewModel}
 
     End Function
 
+    ' LoadLookups is V5's name of LoadLookupsAsync: a list overrides one of the two, and the Async one
+    ' calls LoadLookups only where a list overrides that.
+    Public Overridable Function LoadLookups() As Task(Of Boolean)
+        Return LoadLookupsAsync()
+    End Function
     Public Overridable Async Function LoadLookupsAsync() As Task(Of Boolean)
+        If IsOverridden(GetType(ListBaseViewModelCollection(Of T)), "LoadLookups") Then Return Await LoadLookups()
         Return Await Task.FromResult(True)
     End Function
 

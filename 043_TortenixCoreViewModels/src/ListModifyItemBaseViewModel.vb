@@ -99,17 +99,42 @@ Partial Public MustInherit Class ListModifyItemBaseViewModel
     ''' <summary>Gets the item.</summary>
     ''' <param name="IncludeDependantsMask">The Inclusion mask. See <see cref="ClassTypeEnum"/> for details of the values.</param>
     ''' <returns></returns>
+    ' Each V5 name below and its Async twin are one method: an item overrides one of the two, and
+    ' the Async one calls the V5 one only where an item overrides that.
+    Public Overridable Function GetItem(Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
+        Return GetItemAsync(IncludeDependantsMask)
+    End Function
+    Public Overridable Function GetItem(ByVal ID As Guid, Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
+        Return GetItemAsync(ID, IncludeDependantsMask)
+    End Function
+    Protected Overridable Async Sub LoadLinkedTables()
+        Await LoadLinkedTablesAsync()
+    End Sub
+    Public Overridable Function LoadLookups() As Task(Of Boolean)
+        Return LoadLookupsAsync()
+    End Function
+    Public Overridable Function Save() As Task(Of ServerReplyContext)
+        Return SaveDataAsync()
+    End Function
+    Public Overrides Function SaveDataAsync() As Task(Of ServerReplyContext)
+        If IsOverridden(GetType(ListModifyItemBaseViewModel), "Save") Then Return Save()
+        Return MyBase.SaveDataAsync()
+    End Function
+
     Public Overridable Async Function GetItemAsync(Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext) Implements IListModifyItemBaseViewModel.GetItemAsync
+        If IsOverridden(GetType(ListModifyItemBaseViewModel), "GetItem", GetType(Integer)) Then Return Await GetItem(IncludeDependantsMask)
         ' The base reads nothing and returns an empty reply; subclasses supply the read.
         Return Await Task.FromResult(New ServerReplyContext)
     End Function
 
     ''' <summary>Loads the Lookup tables.</summary>
     Protected Overridable Async Function LoadLinkedTablesAsync() As Task(Of ServerReplyContext) Implements IListModifyItemBaseViewModel.LoadLinkedTablesAsync
+        If IsOverridden(GetType(ListModifyItemBaseViewModel), "LoadLinkedTables") Then LoadLinkedTables()
         Return Await Task.FromResult(New ServerReplyContext)
     End Function
 
     Public Overridable Async Function LoadLookupsAsync() As Task(Of Boolean) Implements IListModifyItemBaseViewModel.LoadLookupsAsync
+        If IsOverridden(GetType(ListModifyItemBaseViewModel), "LoadLookups") Then Return Await LoadLookups()
         ' The base returns False, so callers see no lookups loaded until a subclass overrides
         ' this.
         Return Await Task.FromResult(False)
@@ -146,6 +171,7 @@ Partial Public MustInherit Class ListModifyItemBaseViewModel
     ''' <param name="IncludeDependantsMask">The Inclusion mask. See <see cref="ClassTypeEnum"/> for details of the values.</param>
     ''' <returns></returns>
     Public Overridable Async Function GetItemAsync(ByVal ID As Guid, Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext) Implements IListModifyItemBaseViewModel.GetItemAsync
+        If IsOverridden(GetType(ListModifyItemBaseViewModel), "GetItem", GetType(Guid), GetType(Integer)) Then Return Await GetItem(ID, IncludeDependantsMask)
         Return Await Task.FromResult(New ServerReplyContext)
     End Function
 

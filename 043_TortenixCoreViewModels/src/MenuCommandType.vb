@@ -18,5 +18,12 @@ Public Enum MenuCommandType
   Assistance = 17
   UtilityList = 18
   QuerySelector = 19
+  ' V5's menu types: Task is its name for Tasks.
+  Group = 20
+  TaskMenu = 21
+  Form = 22
+  RecordCardAddNew = 23
+  RecordCardAddInfo = 24
+  Task = Tasks
 
 End Enum

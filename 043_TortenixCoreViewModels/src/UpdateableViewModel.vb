@@ -7,6 +7,16 @@ Partial Public MustInherit Class UpdateableViewModel
   Inherits UpdateableBaseViewModel
   Implements IUpdateableViewModel
 
+  ''' <summary>
+  ''' True when a class below BaseType overrides the method Name that takes ParameterTypes. A
+  ''' method that stands under a V5 name and an Async name calls its twin only when a class
+  ''' overrides the twin.
+  ''' </summary>
+  Protected Function IsOverridden(BaseType As Type, Name As String, ParamArray ParameterTypes() As Type) As Boolean
+    Dim Method = Me.GetType().GetMethod(Name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic, Nothing, ParameterTypes, Nothing)
+    Return Method IsNot Nothing AndAlso Method.DeclaringType IsNot BaseType
+  End Function
+
   Public Property UseMaster As Boolean = False Implements IUpdateableViewModel.UseMaster
   Public Property IsAnonymous As Boolean = False Implements IUpdateableViewModel.IsAnonymous
 

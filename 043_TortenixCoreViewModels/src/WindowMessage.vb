@@ -7,6 +7,12 @@ Partial Public Class WindowMessage
         RecordCardAmended
         RecordCardDeleted
         RefreshToolbar
+        ' V5's names: a lookup collection reloads the row of one ID; the others are aliases.
+        RELOAD_ID
+        RecordUpdated = RecordCardAmended
+        RecordDeleted = RecordCardDeleted
+        ToolbarUpdate = RefreshToolbar
+        Refresh = RefreshToolbar
     End Enum
     Public Property WindowMessageType As WindowMessageTypeEnum
     ''' <summary>

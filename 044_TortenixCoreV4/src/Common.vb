@@ -68,4 +68,67 @@ Public Module Common
     ''' </summary>
     Public HelpViewerInstance As New Help
 
+    ''' <summary>
+    ''' The state of the customer's database against this version of the program, as the start
+    ''' checks it and the database update sets it.
+    ''' </summary>
+    Public Enum DatabaseStates
+        None = 0
+        OK
+        RequiresUpdate
+        RequiresFullUpdate
+        UpdateMajor
+        UpdateMinor
+        DatabaseUpdateFailed
+        CheckFailed
+        Invalid
+    End Enum
+
+    ''' <summary>
+    ''' What the database update window is asked to do.
+    ''' </summary>
+    Public Enum DatabaseUpdateOptions
+        Update = 0
+        Upgrade
+        Install
+        Configure
+        Indexes
+        NameOnly
+    End Enum
+
+    ''' <summary>
+    ''' The signed-in customer's account and licences, loaded at sign-in.
+    ''' </summary>
+    Public CurrentCustomer As CurrentCustomer
+
+    ''' <summary>
+    ''' The dashboard's main window (frmConsole), set when it loads.
+    ''' </summary>
+    Public DashboardConsole As Object
+
+    ''' <summary>
+    ''' Whether lookups and lists include archived records.
+    ''' </summary>
+    Public IncludeArchive As Boolean
+
+    ''' <summary>
+    ''' True when the user signed in with their Windows domain account.
+    ''' </summary>
+    Public isDomainLogin As Boolean
+
+    ''' <summary>
+    ''' True when the program runs under a licence rather than as a trial.
+    ''' </summary>
+    Public RunAsLicensedProduct As Boolean
+
+    ''' <summary>
+    ''' The functions the signed-in user may use, by function key, with their rights.
+    ''' </summary>
+    Public LoadedFunctionList As New Dictionary(Of String, FunctionInfo)
+
+    ''' <summary>
+    ''' The database's state, as last checked.
+    ''' </summary>
+    Public CurrentDatabaseState As DatabaseStates = DatabaseStates.None
+
 End Module

@@ -10,6 +10,21 @@ Public Class CommunicationInfo
         SingleSelection
         MultipleSelection
         SingleAndMultipleSelection
+        ' The names the dashboard's callers use.
+        Individual = SingleSelection
+        NotSelection = SingleSelection
+        Letter = SingleSelection
+        Selection = MultipleSelection
+        BySelection = MultipleSelection
+        MultipleExtract = MultipleSelection
+        Both = SingleAndMultipleSelection
+        All = SingleAndMultipleSelection
+        ToAndBySelection = SingleAndMultipleSelection
+        eMailAndSMS = SingleAndMultipleSelection
+        Email = SingleAndMultipleSelection
+        Text = SingleAndMultipleSelection
+        Extract = SingleAndMultipleSelection
+        ParentsCarers = SingleAndMultipleSelection
     End Enum
 
     ''' <summary>
@@ -23,6 +38,7 @@ Public Class CommunicationInfo
         PartOfAddressMissing = 4
         EmailMissing = 8
         SMSMissing = 16
+        fieldListMissing = AllOfAddressMissing
     End Enum
 
 #End Region

@@ -32,5 +32,10 @@ Public Class DashboardSearch
     Text
     DropDown
     Filter
+    ' The names the dashboard's callers use, as aliases.
+    [NotSet] = [None]
+    [StartsWith] = Text
+    [Exact] = Text
+    [Contains] = Filter
   End Enum
 End Class

@@ -13,6 +13,12 @@ Public Class DocumentDefinitions
         LetterDefinitionTemplates = 6
         FormDefinitions = 7
         FormDefinitionsTemplate = 8
+        ' Names the Insight wizards (046) use: the report wizard lists reports, the letter wizard letters.
+        None = ReportDefinitions
+        Reports = LetterDefinitions
+        LABEL = LabelDefinitions
+        Templates = LetterDefinitionTemplates
+        Forms = FormDefinitions
     End Enum
 
     Private m_tblDocuments As List(Of tblDocument)

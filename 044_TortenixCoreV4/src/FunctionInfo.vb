@@ -17,6 +17,10 @@ Public Class FunctionInfo
     Public Enum FunctionTypes
         Maintain
         Process
+        ' The names the dashboard's callers use.
+        Form = Maintain
+        Display = Maintain
+        Tool = Process
     End Enum
 
     Public Property AllowType() As String

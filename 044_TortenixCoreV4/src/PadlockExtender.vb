@@ -140,6 +140,40 @@ Public Class PadlockExtender
         Return retVal
     End Function
 
+    ''' <summary>
+    ''' Registers the control with its padlock state. Its parent is hooked for painting and clicks
+    ''' once the control has one; a locked padlock disables the control and an open one enables it.
+    ''' </summary>
+    Sub SetEnablePadlock(ByVal ctrl As Component, ByVal value As EnableType)
+        Dim r As Padlock
+        If ListOfExtendedControls.Contains(ctrl) Then
+            r = CType(ListOfExtendedControls(ctrl), Padlock)
+        Else
+            r = New Padlock With {.Margin = 2}
+            ListOfExtendedControls.Add(ctrl, r)
+            Dim c As Control = TryCast(ctrl, Control)
+            If c IsNot Nothing Then
+                If c.Parent Is Nothing Then
+                    AddHandler c.ParentChanged, AddressOf Ctrl_ParentChanged
+                ElseIf Not ListOfExtendedParents.Contains(c.Parent) Then
+                    AddHandler c.Parent.Paint, AddressOf CtrlParentPaint
+                    AddHandler c.Parent.MouseClick, AddressOf Ctrl_MouseClick
+                    ListOfExtendedParents.Add(c.Parent)
+                End If
+            End If
+        End If
+        r.EnableType = value
+        Dim ctl As Control = TryCast(ctrl, Control)
+        If ctl IsNot Nothing Then
+            If value = EnableType.Locked Then
+                ctl.Enabled = False
+            ElseIf value = EnableType.Open Then
+                ctl.Enabled = True
+            End If
+            If ctl.Parent IsNot Nothing Then ctl.Parent.Invalidate()
+        End If
+    End Sub
+
     Sub SetPadlockMargin(ByVal ctrl As Component, ByVal value As Integer)
         If ListOfExtendedControls.Contains(ctrl) Then
             Dim r As Padlock = CType(ListOfExtendedControls(ctrl), Padlock)

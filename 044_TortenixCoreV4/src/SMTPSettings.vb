@@ -106,6 +106,13 @@ Public Class SMTPSettings
     End Function
 
     ''' <summary>
+    ''' Loads the saved settings as they are, without asking for missing ones.
+    ''' </summary>
+    Public Sub GetSettingsNoValidation()
+        LoadSettings()
+    End Sub
+
+    ''' <summary>
     ''' Writes the settings to the user's settings folder.
     ''' </summary>
     Public Sub SaveSettings()

@@ -35,6 +35,11 @@ Public Enum ContactActivityTypeEnum
 	EnableLiveParentAccessEmail = 11
 
 
+	' The names the dashboard's callers use, as aliases.
+	[LiveTeachingAccessEnabled] = EnableLiveTeacherAccessEmail
+	[LiveAccessEmployee] = EnableLiveTeacherAccessEmail
+	[LiveOfficeAccessEnabled] = EnableLiveParentAccessEmail
+	[LiveAccess] = EnableLiveParentAccessEmail
 End Enum
 
 ''' <summary>
@@ -45,6 +50,11 @@ Public Enum ContactActivityAttachmentTypeEnum
 	Audio = 2
 	Image = 3
 	File = 4
+	' The names the dashboard's callers use, as aliases.
+	[Other] = File
+	[Document] = File
+	[Picture] = Image
+	[Preferences] = Text
 End Enum
 
 
@@ -57,6 +67,53 @@ Public Enum TortenixInsightOptionEnum
 	Report = 5
 	MailMerge = 6
 	CreateDocument = 7
+	' What Insight (046) does once its data is read: the names it uses for the kinds above, and its own.
+	Other = 8
+	InsightGraph = 9
+	InsightPivot = 10
+	InsightAnalysisExplorer = 11
+	InsightListEditor = 12
+	InsightGanttChart = 13
+	InsightNone = None
+	NotSpecified = None
+	Emails = Email
+	Letters = Write
+	ReLoadWorkspace = Write
+	PrintWith = Write
+	Labels = Label
+	LabelSetup = Label
+	PrintDirect = Label
+	Reports = Report
+	InsightReport = Report
+	Visualise = Other
+	' The names the dashboard's callers use, as aliases.
+	[EmailMerge] = Email
+	[EmailOption] = Email
+	[GenerateLabels] = Label
+	[GenerateReport] = Report
+	[JustRecords] = Report
+	[LabelMerge] = Label
+	[LabelOption] = Label
+	[Letter] = Write
+	[LetterMerge] = MailMerge
+	[LetterOption] = Write
+	[NormalMode] = None
+	[OUTLOOK] = Email
+	[OutputEMailLabels] = Label
+	[OutputMailMerge] = MailMerge
+	[OutputPostalLabels] = Label
+	[OutputReport] = Report
+	[OutputSMS] = SMS
+	[PDFViewer] = Report
+	[ProduceLabel] = Label
+	[ReportInsight] = Report
+	[ReportOpion] = Report
+	[RichTextPanel] = Write
+	[SMSOption] = SMS
+	[SmsMerge] = SMS
+	[ViewDefinitionOnly] = Report
+	[WORD] = Write
+	[WORDMailShot] = MailMerge
 End Enum
 
 ''' <summary>
@@ -70,6 +127,27 @@ Public Enum TortenixProductID
 	TortenixAquiant = 5
 	TortenixLiveTeacher = 8
 	TortenixLiveParent = 9
+	' The names the dashboard's callers use, as aliases.
+	[Aquiant] = TortenixAquiant
+	[BE] = TortenixEnsembleEnterprise
+	[CARE] = TortenixAquiant
+	[Core] = TortenixEnsembleEnterprise
+	[CurrentManagement] = TortenixEnsembleEnterprise
+	[Dance] = TortenixEnsembleEnterprise
+	[Education] = TortenixEnsembleEnterprise
+	[Enterprise] = TortenixEnsembleEnterprise
+	[Finance] = TortenixEnsembleEnterprise
+	[GOVERNORSERVICE] = TortenixQuorum
+	[HousingRegister] = TortenixAquiant
+	[Lite] = TortenixEnsembleLite
+	[MyOpportunity] = TortenixEnsembleEnterprise
+	[OE] = TortenixEnsembleEnterprise
+	[Quorum] = TortenixQuorum
+	[SSP] = TortenixAquiant
+	[Schools] = TortenixEnsembleEnterprise
+	[TortenixEmployee] = TortenixEnsembleEnterprise
+	[TortenixSchool] = TortenixEnsembleEnterprise
+	[Zendevio] = TortenixEnsembleEnterprise
 End Enum
 
 
@@ -77,6 +155,12 @@ Public Enum ProcessInlineImages
 	None = 0
 	ConvertSystemImagesToInline = 1
 	ConvertInLineImagesToSystem = 2
+	Ignore = None
+	FullFilePath = ConvertInLineImagesToSystem
+	' The names the dashboard's callers use, as aliases.
+	[Default] = None
+	[Never] = None
+	[True] = ConvertSystemImagesToInline
 End Enum
 
 Public Enum ReadyState

@@ -11,11 +11,11 @@ Namespace Infragistics.Documents.Excel
         Excel2007
     End Enum
 
-    Public Class WorksheetCell
+    Partial Public Class WorksheetCell
         Public Property Value As Object
     End Class
 
-    Public Class WorksheetCellCollection
+    Partial Public Class WorksheetCellCollection
         Private ReadOnly m_Cells As New SortedDictionary(Of Integer, WorksheetCell)
         Default Public ReadOnly Property Item(index As Integer) As WorksheetCell
             Get
@@ -34,12 +34,12 @@ Namespace Infragistics.Documents.Excel
         End Property
     End Class
 
-    Public Class WorksheetRow
+    Partial Public Class WorksheetRow
         Public ReadOnly Property Cells As New WorksheetCellCollection()
         Public Property Height As Integer
     End Class
 
-    Public Class WorksheetRowCollection
+    Partial Public Class WorksheetRowCollection
         Private ReadOnly m_Rows As New SortedDictionary(Of Integer, WorksheetRow)
         Default Public ReadOnly Property Item(index As Integer) As WorksheetRow
             Get
@@ -58,7 +58,7 @@ Namespace Infragistics.Documents.Excel
         End Property
     End Class
 
-    Public Class Worksheet
+    Partial Public Class Worksheet
         Friend Sub New(name As String)
             Me.Name = name
         End Sub

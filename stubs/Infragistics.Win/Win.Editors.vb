@@ -110,6 +110,7 @@ Namespace Infragistics.Win.UltraWinEditors
         [Integer] = 0
         [Double]
         [Decimal]
+        [Single]
     End Enum
 
     ''' <summary>A number editor whose Value is an Object.</summary>

@@ -114,3 +114,26 @@ Namespace Infragistics.Win.UltraWinGrid
     End Class
 
 End Namespace
+
+Namespace Infragistics.Win.UltraWinGrid
+
+    Partial Public Class UltraGridLayout
+        ''' <summary>The grid this layout lays out (set by the grid).</summary>
+        Friend Property Grid As UltraGridBase
+        Public Property RowConnectorStyle As RowConnectorStyle
+        Public ReadOnly Property Rows As RowsCollection
+            Get
+                Return If(Grid Is Nothing, Nothing, Grid.Rows)
+            End Get
+        End Property
+        Public Property ActiveRow As UltraGridRow
+            Get
+                Return If(Grid Is Nothing, Nothing, Grid.ActiveRow)
+            End Get
+            Set(value As UltraGridRow)
+                If Grid IsNot Nothing Then Grid.ActiveRow = value
+            End Set
+        End Property
+    End Class
+
+End Namespace

@@ -395,7 +395,7 @@ Namespace Infragistics.Win.UltraWinGrid
     End Class
 
     ''' <summary>One level of the bound data: its columns and settings.</summary>
-    Public Class UltraGridBand
+    Partial Public Class UltraGridBand
         Public Sub New()
             Me.New("", -1)
         End Sub
@@ -413,8 +413,8 @@ Namespace Infragistics.Win.UltraWinGrid
         Public Property Hidden As Boolean
         Public Property CardView As Boolean
         Public Property AutoPreviewEnabled As Boolean
-        Public Property SortedColumns As New Collection(Of UltraGridColumn)
-        Public Property Summaries As New Collection(Of Object)
+        Public Property SortedColumns As New SortedColumnsCollection(Me)
+        Public Property Summaries As New SummariesCollection(Me)
         Public Property Layout As UltraGridLayout
     End Class
 
@@ -443,7 +443,7 @@ Namespace Infragistics.Win.UltraWinGrid
     End Class
 
     ''' <summary>The layout of a grid: bands, overrides and look.</summary>
-    Public Class UltraGridLayout
+    Partial Public Class UltraGridLayout
         Public Sub New()
             BandsSerializer = New BandsSerializer(Me)
         End Sub
@@ -605,7 +605,7 @@ Namespace Infragistics.Win.UltraWinGrid
         End Property
         Public ReadOnly Property IsFilteredOut As Boolean
             Get
-                Return False
+                Return Band IsNot Nothing AndAlso Not Band.ColumnFilters.RowMeetsCriteria(Me)
             End Get
         End Property
         Public ReadOnly Property IsActiveRow As Boolean
@@ -908,6 +908,7 @@ Namespace Infragistics.Win.UltraWinGrid
 
         Public Sub New()
             m_RowsView = New RowsCollection(m_Rows)
+            m_Layout.Grid = Me
         End Sub
 
         Public Property DisplayLayout As UltraGridLayout
@@ -916,6 +917,7 @@ Namespace Infragistics.Win.UltraWinGrid
             End Get
             Set(value As UltraGridLayout)
                 m_Layout = value
+                m_Layout.Grid = Me
             End Set
         End Property
         Public Property UseAppStyling As Boolean = True

@@ -40,7 +40,7 @@ Namespace Infragistics.Win.UltraWinListView
     End Class
 
     ''' <summary>An item, by Key; Value is its text.</summary>
-    Public Class UltraListViewItem
+    Partial Public Class UltraListViewItem
         Inherits ListViewItem
         Public Sub New()
         End Sub
@@ -183,7 +183,7 @@ Namespace Infragistics.Win.UltraWinListView
         End Property
     End Class
 
-    Public Class UltraListView
+    Partial Public Class UltraListView
         Inherits ListView
         Implements ISupportInitialize
         Private ReadOnly m_Items As UltraListViewItemsCollection

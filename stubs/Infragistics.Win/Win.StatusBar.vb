@@ -40,7 +40,7 @@ Namespace Infragistics.Win.UltraWinStatusBar
         VisualStudio2005
     End Enum
 
-    Public Class ProgressBarInfo
+    Partial Public Class ProgressBarInfo
         Private m_Value As Integer
         Friend Owner As UltraStatusPanel
         Public Property Minimum As Integer

@@ -60,3 +60,42 @@ Namespace Infragistics.Win.UltraWinTabControl
     End Class
 
 End Namespace
+
+Namespace Infragistics.Win.UltraWinTabControl
+
+    Partial Public Class UltraTabsCollection
+        ''' <summary>Walks the tabs in order.</summary>
+        Public Class TabEnumerator
+            Implements IEnumerator(Of UltraTab)
+            Private ReadOnly m_Tabs As IList(Of UltraTab)
+            Private m_Index As Integer = -1
+            Friend Sub New(tabs As IList(Of UltraTab))
+                m_Tabs = tabs
+            End Sub
+            Public ReadOnly Property Current As UltraTab Implements IEnumerator(Of UltraTab).Current
+                Get
+                    Return m_Tabs(m_Index)
+                End Get
+            End Property
+            Private ReadOnly Property Current1 As Object Implements IEnumerator.Current
+                Get
+                    Return Current
+                End Get
+            End Property
+            Public Function MoveNext() As Boolean Implements IEnumerator.MoveNext
+                m_Index += 1
+                Return m_Index < m_Tabs.Count
+            End Function
+            Public Sub Reset() Implements IEnumerator.Reset
+                m_Index = -1
+            End Sub
+            Public Sub Dispose() Implements IDisposable.Dispose
+            End Sub
+        End Class
+
+        Public Shadows Function GetEnumerator() As TabEnumerator
+            Return New TabEnumerator(Items)
+        End Function
+    End Class
+
+End Namespace

@@ -36,6 +36,9 @@ Namespace Infragistics.Win.UltraWinTabControl
         Excel
         StateButtons
         NotePage
+        VisualStudio
+        Visio
+        Normal = [Default]
     End Enum
 
     ''' <summary>The page of controls that one tab shows.</summary>
@@ -110,7 +113,7 @@ Namespace Infragistics.Win.UltraWinTabControl
         End Property
     End Class
 
-    Public Class UltraTabsCollection
+    Partial Public Class UltraTabsCollection
         Inherits Collection(Of UltraTab)
         Private ReadOnly m_Owner As UltraTabControl
         Friend Sub New(owner As UltraTabControl)

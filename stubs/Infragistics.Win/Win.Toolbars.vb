@@ -101,11 +101,13 @@ Namespace Infragistics.Win.UltraWinToolbars
 
     ''' <summary>Properties that all instances of one tool share.</summary>
     Public Class SharedProps
-        Public Property Caption As String = ""
+        Inherits ToolPropsBase
+        Public Sub New()
+            Caption = ""
+        End Sub
         Public Property CustomizerCaption As String
         Public Property Category As String
         Public Property DescriptionOnMenu As String
-        Public Property DisplayStyle As ToolDisplayStyle
         Public Property Enabled As Boolean = True
         Public Property Visible As Boolean = True
         Public Property ToolTipText As String
@@ -113,32 +115,29 @@ Namespace Infragistics.Win.UltraWinToolbars
         Public Property StatusText As String
         Public Property Shortcut As Shortcut
         Public Property PopularCommand As Boolean
-        Public Property Width As Integer
-        Public Property Tag As Object
         Public Property ShowInCustomizer As Boolean = True
-        Public Property AppearancesSmall As New AppearancesHolder()
-        Public Property AppearancesLarge As New AppearancesHolder()
         Public Property MergeOrder As Integer
     End Class
 
     ''' <summary>Properties of one instance of a tool (its place in a group, toolbar or menu).</summary>
     Public Class ToolInstanceProps
+        Inherits ToolPropsBase
         Public Property IsFirstInGroup As Boolean
         Public Property PreferredSizeOnRibbon As RibbonToolSize
         Public Property MinimumSizeOnRibbon As RibbonToolSize
         Public Property MaximumSizeOnRibbon As RibbonToolSize
         Public Property Visible As DefaultableBoolean
-        Public Property Tag As Object
-        Public Property Width As Integer
         Public Property ButtonGroup As String
-        Public Property Caption As String
-        Public Property DisplayStyle As ToolDisplayStyle
-        Public Property AppearancesSmall As New AppearancesHolder()
-        Public Property AppearancesLarge As New AppearancesHolder()
     End Class
 
+    ''' <summary>What the shared and the instance properties of a tool have in common.</summary>
     Public Class ToolPropsBase
-        Inherits ToolInstanceProps
+        Public Property Caption As String
+        Public Property DisplayStyle As ToolDisplayStyle
+        Public Property Width As Integer
+        Public Property Tag As Object
+        Public Property AppearancesSmall As New AppearancesHolder()
+        Public Property AppearancesLarge As New AppearancesHolder()
     End Class
 
     Public Class PopupMenuToolSettings
@@ -147,7 +146,7 @@ Namespace Infragistics.Win.UltraWinToolbars
     End Class
 
     ''' <summary>A command of the toolbars manager, by Key.</summary>
-    Public MustInherit Class ToolBase
+    Partial Public MustInherit Class ToolBase
         Private m_SharedProps As New SharedProps()
         Private m_InstanceProps As ToolInstanceProps
         Friend Owner As ToolsCollection
@@ -362,21 +361,28 @@ Namespace Infragistics.Win.UltraWinToolbars
                 SelectedItem = ValueList.ValueListItems.ValueListItemFromValue(value)
             End Set
         End Property
-        Public ReadOnly Property Text As String
+        Private m_Text As String = ""
+        ''' <summary>The selected item's text; text that no item shows stands as typed (no item selected).</summary>
+        Public Overridable Property Text As String
             Get
                 Dim item = SelectedItem
-                Return If(item Is Nothing, "", item.DisplayText)
+                Return If(item Is Nothing, m_Text, item.DisplayText)
             End Get
+            Set(value As String)
+                Dim match = ValueList.ValueListItems.Cast(Of ValueListItem)().FirstOrDefault(Function(i) i.DisplayText = value)
+                m_Text = If(match Is Nothing, value, "")
+                SelectedItem = match
+            End Set
         End Property
     End Class
 
     ''' <summary>A menu of tools.</summary>
-    Public Class PopupMenuTool
+    Partial Public Class PopupMenuTool
         Inherits ToolBase
         Private m_Tools As ToolsCollection
         Public Sub New(key As String)
             MyBase.New(key)
-            m_Tools = New ToolsCollection(Function() ToolbarsManager, False)
+            m_Tools = New ToolsCollection(Function() ToolbarsManager, False) With {.Owner = Me}
         End Sub
         Public Property DropDownArrowStyle As DropDownArrowStyle
         Public ReadOnly Property Settings As New PopupMenuToolSettings()
@@ -388,7 +394,7 @@ Namespace Infragistics.Win.UltraWinToolbars
             End Get
         End Property
         Protected Overrides Sub InitInstance(root As ToolBase)
-            m_Tools = New ToolsCollection(Function() ToolbarsManager, False)
+            m_Tools = New ToolsCollection(Function() ToolbarsManager, False) With {.Owner = Me}
         End Sub
     End Class
 
@@ -492,7 +498,7 @@ Namespace Infragistics.Win.UltraWinToolbars
     End Class
 
     ''' <summary>Tools by index or key. The manager's own collection holds the tools; the others hold instances of them.</summary>
-    Public Class ToolsCollection
+    Partial Public Class ToolsCollection
         Inherits Collection(Of ToolBase)
         Private ReadOnly m_Manager As Func(Of UltraToolbarsManager)
         Friend ReadOnly IsRoot As Boolean
@@ -899,7 +905,7 @@ Namespace Infragistics.Win.UltraWinToolbars
 #End Region
 
     ''' <summary>The toolbars manager: tools by key, the ribbon and the toolbars of one form or user control.</summary>
-    Public Class UltraToolbarsManager
+    Partial Public Class UltraToolbarsManager
         Inherits Component
         Implements ISupportInitialize
         Private ReadOnly m_Tools As ToolsCollection

@@ -179,3 +179,33 @@ Namespace Infragistics.Win.UltraWinTree
     End Class
 
 End Namespace
+
+Namespace Infragistics.Win.UltraWinTree
+
+    Public Enum HideExpansionIndicators
+        None = 0
+        All
+        ForChildlessNodes
+    End Enum
+
+    ''' <summary>The settings a tree gives all its nodes (the library's name for the node override).</summary>
+    Public Class Override
+        Inherits NodeOverride
+        Public Property LabelEdit As DefaultableBoolean
+    End Class
+
+    Partial Public Class UltraTree
+        Private m_HideExpansionIndicators As HideExpansionIndicators
+        ''' <summary>All hides the plus and minus of every node.</summary>
+        Public Property HideExpansionIndicators As HideExpansionIndicators
+            Get
+                Return m_HideExpansionIndicators
+            End Get
+            Set(value As HideExpansionIndicators)
+                m_HideExpansionIndicators = value
+                ShowPlusMinus = (value <> HideExpansionIndicators.All)
+            End Set
+        End Property
+    End Class
+
+End Namespace

@@ -250,7 +250,7 @@ Namespace Infragistics.Win.UltraWinTree
                 Return New SelectedNodesCollection(list)
             End Get
         End Property
-        Public ReadOnly Property Override As New NodeOverride()
+        Public Property Override As New NodeOverride()
         Public Property DisplayStyle As UltraTreeDisplayStyle
         Public Property NodeConnectorStyle As NodeConnectorStyle
         Public Property NodeConnectorColor As Color

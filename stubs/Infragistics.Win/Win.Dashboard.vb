@@ -1,0 +1,268 @@
+' Stand-in for members of the commercial WinForms control library (Infragistics.Win.*) that the V4
+' dashboard (006) calls, which can't be had: added to the plain stand-in's types on Windows Forms'
+' own controls.
+
+Namespace Infragistics.Win
+
+    Public Enum ToolTipTextStyle
+        [Default]
+        Raw
+        Formatted
+    End Enum
+
+    Public Enum ButtonDisplayStyle
+        Always
+        OnMouseEnter
+        OnMouseEnterOrFocus
+        Never
+        OnFocus
+    End Enum
+
+    Public Enum AutoCompleteMode
+        [Default]
+        None
+        Suggest
+        Append
+        SuggestAppend
+    End Enum
+
+    Public Enum SaveSettingsFormat
+        Binary
+        Xml
+    End Enum
+
+    Partial Public Class ValueListItem
+        ''' <summary>Whether the item is ticked where its list shows check boxes.</summary>
+        Public Property CheckState As CheckState
+    End Class
+
+    Partial Public Class FontData
+        Public Property Strikeout As DefaultableBoolean
+    End Class
+
+End Namespace
+
+Namespace Infragistics.Win.UltraWinToolTip
+
+    Partial Public Class UltraToolTipInfo
+        Private m_Formatted As String
+        ''' <summary>The tooltip text with simple markup; the plain text is what shows.</summary>
+        Public Property ToolTipTextFormatted As String
+            Get
+                Return m_Formatted
+            End Get
+            Set(value As String)
+                m_Formatted = value
+                If value IsNot Nothing Then
+                    ToolTipText = System.Text.RegularExpressions.Regex.Replace(value.Replace("<br/>", vbCrLf).Replace("<br />", vbCrLf), "<[^>]+>", "")
+                End If
+            End Set
+        End Property
+        Public Property ToolTipTextStyle As ToolTipTextStyle
+        Public Property ToolTipTitleAppearance As New Appearance()
+    End Class
+
+    Partial Public Class UltraToolTipManager
+        Public Property ToolTipTitle As String
+    End Class
+
+End Namespace
+
+Namespace Infragistics.Win.UltraWinTabControl
+
+    Partial Public Class UltraTab
+        ''' <summary>The tab's place among the visible tabs of its control, -1 when hidden.</summary>
+        Public ReadOnly Property VisibleIndex As Integer
+            Get
+                If Control Is Nothing Then Return -1
+                Return Control.VisibleTabs.IndexOf(Me)
+            End Get
+        End Property
+    End Class
+
+    Partial Public Class UltraTabControl
+        ''' <summary>The visible tabs, in order.</summary>
+        Public ReadOnly Property VisibleTabs As List(Of UltraTab)
+            Get
+                Dim list As New List(Of UltraTab)
+                For Each t As UltraTab In Tabs
+                    If t.Visible Then list.Add(t)
+                Next
+                Return list
+            End Get
+        End Property
+    End Class
+
+End Namespace
+
+Namespace Infragistics.Win.UltraWinEditors
+
+    Public MustInherit Class EditorButtonBase
+        Public Property Key As String
+        Public Property Tag As Object
+        Public Property Enabled As Boolean = True
+        Public Property Visible As Boolean = True
+        Public Property Appearance As New Appearance()
+        Public Property Width As Integer
+    End Class
+
+    Public Class EditorButton
+        Inherits EditorButtonBase
+        Public Sub New()
+        End Sub
+        Public Sub New(key As String)
+            Me.Key = key
+        End Sub
+        Public Property Text As String
+        Public Property ButtonStyle As UIElementButtonStyle
+    End Class
+
+    Public Class EditorButtonsCollection
+        Inherits System.Collections.ObjectModel.Collection(Of EditorButtonBase)
+        Default Public Overloads ReadOnly Property Item(key As String) As EditorButtonBase
+            Get
+                Return Me.FirstOrDefault(Function(b) String.Equals(b.Key, key, StringComparison.OrdinalIgnoreCase))
+            End Get
+        End Property
+        Public Sub AddRange(buttons As EditorButtonBase())
+            For Each b In buttons
+                Add(b)
+            Next
+        End Sub
+    End Class
+
+    Public Class EditorButtonEventArgs
+        Inherits EventArgs
+        Public Sub New(button As EditorButtonBase, context As Object)
+            Me.Button = button
+            Me.Context = context
+        End Sub
+        Public ReadOnly Property Button As EditorButtonBase
+        Public ReadOnly Property Context As Object
+    End Class
+
+    Public Delegate Sub EditorButtonEventHandler(sender As Object, e As EditorButtonEventArgs)
+
+    Partial Public Class UltraTextEditor
+        Public ReadOnly Property ButtonsRight As New EditorButtonsCollection()
+        Public ReadOnly Property ButtonsLeft As New EditorButtonsCollection()
+        Public Event EditorButtonClick As EditorButtonEventHandler
+        ''' <summary>Raises EditorButtonClick for the given button, as a click on it does.</summary>
+        Public Sub PerformEditorButtonClick(button As EditorButtonBase)
+            RaiseEvent EditorButtonClick(Me, New EditorButtonEventArgs(button, Nothing))
+        End Sub
+        Public ReadOnly Property Editor As Object
+            Get
+                Return Me
+            End Get
+        End Property
+        Public Property SpellChecker As Object
+        Public ReadOnly Property IsInEditMode As Boolean
+            Get
+                Return Focused
+            End Get
+        End Property
+    End Class
+
+    Partial Public Class UltraNumericEditor
+        Public Property FormatString As String
+        Public Property SpinButtonDisplayStyle As ButtonDisplayStyle
+        Public Property SpinIncrement As Object
+        Public Property NullText As String
+    End Class
+
+    Partial Public Class UltraDateTimeEditor
+        Public Property SpinButtonDisplayStyle As ButtonDisplayStyle
+        Public Property [ReadOnly] As Boolean
+            Get
+                Return Not Enabled
+            End Get
+            Set(value As Boolean)
+                Enabled = Not value
+            End Set
+        End Property
+    End Class
+
+    Partial Public Class UltraOptionSet
+        Public Property BackColorInternal As Color
+            Get
+                Return BackColor
+            End Get
+            Set(value As Color)
+                BackColor = value
+            End Set
+        End Property
+    End Class
+
+    Partial Public Class UltraCheckEditor
+        Public Property CheckedValue As Object
+            Get
+                Return Checked
+            End Get
+            Set(value As Object)
+                Checked = value IsNot Nothing AndAlso Not TypeOf value Is DBNull AndAlso CBool(value)
+            End Set
+        End Property
+        Public Event CheckedValueChanged As EventHandler
+        Protected Overrides Sub OnCheckStateChanged(e As EventArgs)
+            MyBase.OnCheckStateChanged(e)
+            RaiseEvent CheckedValueChanged(Me, e)
+        End Sub
+    End Class
+
+    Partial Public Class UltraComboEditor
+        ''' <summary>Whether the typed text matches an item of the list.</summary>
+        Public Function IsItemInList() As Boolean
+            Return FindStringExact(Text) >= 0
+        End Function
+    End Class
+
+End Namespace
+
+Namespace Infragistics.Win.Misc
+
+    Partial Public Class UltraGroupBox
+        Public Property BackColorInternal As Color
+            Get
+                Return BackColor
+            End Get
+            Set(value As Color)
+                BackColor = value
+            End Set
+        End Property
+    End Class
+
+    Partial Public Class UltraLabel
+        Public Property UseOsThemes As DefaultableBoolean
+        Public Property ImageTransparentColor As Color
+    End Class
+
+    Partial Public Class UltraButton
+        Public Property UseOsThemes As DefaultableBoolean
+    End Class
+
+End Namespace
+
+Namespace Infragistics.Win.UltraWinListView
+
+    Partial Public Class UltraListViewMainColumn
+        Public Property Width As Integer
+            Get
+                Return If(m_Owner.Columns.Count = 0, 0, m_Owner.Columns(0).Width)
+            End Get
+            Set(value As Integer)
+                If m_Owner.Columns.Count = 0 Then m_Owner.Columns.Add("", value) Else m_Owner.Columns(0).Width = value
+            End Set
+        End Property
+        Public Property DataType As Type = GetType(String)
+        Public Property VisiblePositionInDetailsView As Integer
+        Public Property Sorting As Sorting
+    End Class
+
+    Public Enum Sorting
+        None
+        Ascending
+        Descending
+    End Enum
+
+End Namespace
