@@ -37,7 +37,7 @@ Public Class Contact
     ''' Only records with tracked changes go to the service, in one batch call. Each is accepted
     ''' only after that call returns, so if it throws, they all stay marked as changed.
     ''' </summary>
-    Sub UpdateContactList(ByVal UpdateContext As UpdateContext, ByVal tblContactList As System.Collections.Generic.List(Of Models.tblContact))
+    Sub UpdateContactList(ByVal UpdateContext As UpdateContext, ByVal tblContactList As System.Collections.Generic.List(Of DataObject.Models.tblContact))
         'Carry out the ability to check updates on LOCAL Side
         Dim ChangesList = (From O In tblContactList Where O.HasChanges = True).ToList
         Client.UpdateListOfContacts(Me.ConnectionKey, UpdateContext, ChangesList)
@@ -82,7 +82,7 @@ Public Class Contact
     Function GetContactLists(ByVal ContactID As System.Guid) As System.Collections.Generic.List(Of Tortenix.DataObject.Models.tblContactList)
         Dim ContactLists As Generic.List(Of Tortenix.DataObject.Models.tblContactList)
         ' Copying into a new List gives callers a List whatever collection type the proxy returns.
-        ContactLists = New Generic.List(Of Models.tblContactList)(Client.GetContactLists(Me.ConnectionKey, ContactID))
+        ContactLists = New Generic.List(Of DataObject.Models.tblContactList)(Client.GetContactLists(Me.ConnectionKey, ContactID))
 
         Return ContactLists
     End Function
@@ -191,13 +191,13 @@ Public Class Contact
 
     Function GetContactAssociationsForParentContactRecord(ByVal ParentContactID As Guid) As List(Of Tortenix.DataObject.Models.tblContactAssociation)
         Dim ContactList As System.Collections.Generic.List(Of Tortenix.DataObject.Models.tblContactAssociation)
-        ContactList = New Generic.List(Of Models.tblContactAssociation)(Client.GetContactAssociationsForParentContactRecord(Me.ConnectionKey, ParentContactID))
+        ContactList = New Generic.List(Of DataObject.Models.tblContactAssociation)(Client.GetContactAssociationsForParentContactRecord(Me.ConnectionKey, ParentContactID))
         Return ContactList
     End Function
 
     Function GetContactAssociationsForChildContactRecord(ByVal ChildContactID As Guid) As List(Of Tortenix.DataObject.Models.tblContact)
         Dim ContactList As System.Collections.Generic.List(Of Tortenix.DataObject.Models.tblContact)
-        ContactList = New Generic.List(Of Models.tblContact)(Client.GetContactAssociationsForChildContactRecord(Me.ConnectionKey, ChildContactID))
+        ContactList = New Generic.List(Of DataObject.Models.tblContact)(Client.GetContactAssociationsForChildContactRecord(Me.ConnectionKey, ChildContactID))
         Return ContactList
     End Function
 
@@ -242,7 +242,7 @@ Public Class Contact
     End Function
 
     Function GetContactDuplicates(ByVal tblContactCheck As Tortenix.DataObject.Models.tblContact) As System.Collections.Generic.List(Of Tortenix.DataObject.Models.tblContact)
-        Return New Generic.List(Of Models.tblContact)(Client.GetContactDuplicates(Me.ConnectionKey, tblContactCheck))
+        Return New Generic.List(Of DataObject.Models.tblContact)(Client.GetContactDuplicates(Me.ConnectionKey, tblContactCheck))
     End Function
 
     Function GetContactAndAllContactTypes(ByVal ContactID As System.Guid) As Tortenix.DataObject.Models.tblContact

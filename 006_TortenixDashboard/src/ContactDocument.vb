@@ -15,7 +15,7 @@ Public Class ContactDocument
         Return New System.ServiceModel.EndpointAddress(DashboardCloudService.getEndpointAddress("ContactDocument", "Dashboard"))
     End Function
 
-    Function GetContactDocument(ByVal tblContactDocument As Models.tblContactDocument) As Models.tblContactDocument
+    Function GetContactDocument(ByVal tblContactDocument As DataObject.Models.tblContactDocument) As DataObject.Models.tblContactDocument
 
         ' Tracking is stopped while the content loads, so filling ContactDocument is not recorded
         ' as a change. It is then restarted so that only later edits count. The passed record is
@@ -28,12 +28,12 @@ Public Class ContactDocument
     End Function
 
 
-    Function GetContactDocumentList(ByVal ContactID As Guid) As Generic.List(Of Models.tblContactDocument)
-        GetContactDocumentList = New Generic.List(Of Models.tblContactDocument)(Client.GetContactDocumentList(Me.ConnectionKey, ContactID))
+    Function GetContactDocumentList(ByVal ContactID As Guid) As Generic.List(Of DataObject.Models.tblContactDocument)
+        GetContactDocumentList = New Generic.List(Of DataObject.Models.tblContactDocument)(Client.GetContactDocumentList(Me.ConnectionKey, ContactID))
     End Function
 
 
-    Sub UpdateContactDocument(ByVal UpdateContext As UpdateContext, ByVal tblContactDocument As Models.tblContactDocument)
+    Sub UpdateContactDocument(ByVal UpdateContext As UpdateContext, ByVal tblContactDocument As DataObject.Models.tblContactDocument)
         ' Nothing is sent when the record has no tracked changes.
         If tblContactDocument.HasChanges = True Then
             Client.UpdateContactDocument(Me.ConnectionKey, UpdateContext, tblContactDocument)

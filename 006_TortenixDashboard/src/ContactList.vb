@@ -33,7 +33,7 @@ Public Class ContactList
     End Function
 
     Function GetContactListMemberByContactList(ByVal ContactID As System.Guid, ByVal ContactListID As Guid) As Tortenix.DataObject.Models.tblContactListMember
-        Dim tblContactListMember = New Models.tblContactListMember
+        Dim tblContactListMember = New DataObject.Models.tblContactListMember
 
         tblContactListMember = Client.GetContactListMemberByContactList(Me.ConnectionKey, ContactID, ContactListID)
         ' Tracking is started on the fetched member so later edits show in HasChanges and are sent
@@ -50,8 +50,8 @@ Public Class ContactList
     End Sub
 
     Function GetContactListMember(ByVal ContactListID As System.Guid) As System.Collections.Generic.List(Of Tortenix.DataObject.Models.tblContactListMember)
-        Dim tblContactListMemberList As System.Collections.Generic.List(Of Tortenix.DataObject.Models.tblContactListMember) = New List(Of Models.tblContactListMember)
-        tblContactListMemberList = New Generic.List(Of Models.tblContactListMember)(Client.GetContactListMembers(Me.ConnectionKey, ContactListID))
+        Dim tblContactListMemberList As System.Collections.Generic.List(Of Tortenix.DataObject.Models.tblContactListMember) = New List(Of DataObject.Models.tblContactListMember)
+        tblContactListMemberList = New Generic.List(Of DataObject.Models.tblContactListMember)(Client.GetContactListMembers(Me.ConnectionKey, ContactListID))
 
         For Each tblContactListMember In tblContactListMemberList
 
@@ -63,7 +63,7 @@ Public Class ContactList
         Return tblContactListMemberList
     End Function
 
-    Public Function ValidateContactList(ByVal tblContactList As Models.tblContactList) As String
+    Public Function ValidateContactList(ByVal tblContactList As DataObject.Models.tblContactList) As String
 
         If tblContactList.ContactListName = "" Then Return "Please enter a name for the Contact List"
 

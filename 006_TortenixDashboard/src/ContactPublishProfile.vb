@@ -16,14 +16,14 @@ Public Class ContactPublishProfile
         Return New System.ServiceModel.EndpointAddress(DashboardCloudService.getEndpointAddress("ContactPublishProfile", "Dashboard"))
     End Function
 
-    Function GetContactPublishProfile(ByVal ContactID As System.Guid?) As List(Of Models.tblContactPublishProfile)
-        Dim tblList As List(Of Models.tblContactPublishProfile) = Nothing
+    Function GetContactPublishProfile(ByVal ContactID As System.Guid?) As List(Of DataObject.Models.tblContactPublishProfile)
+        Dim tblList As List(Of DataObject.Models.tblContactPublishProfile) = Nothing
         ' ContactID may be Nothing and is passed to the service as it is.
-        tblList = New List(Of Models.tblContactPublishProfile)(Client.GetContactPublishProfile(Me.ConnectionKey, ContactID)).ToList
+        tblList = New List(Of DataObject.Models.tblContactPublishProfile)(Client.GetContactPublishProfile(Me.ConnectionKey, ContactID)).ToList
         Return tblList
     End Function
 
-    Sub UpdateContactPublishProfile(ByVal UpdateContext As Tortenix.DataObject.UpdateContext, ByVal listContactPublishProfile As List(Of Models.tblContactPublishProfile))
+    Sub UpdateContactPublishProfile(ByVal UpdateContext As Tortenix.DataObject.UpdateContext, ByVal listContactPublishProfile As List(Of DataObject.Models.tblContactPublishProfile))
         ' Only profiles with tracked changes are sent, and the call is skipped when there are
         ' none. Changes are accepted after the call returns, so a failed call leaves them marked
         ' for resending.
@@ -34,7 +34,7 @@ Public Class ContactPublishProfile
         End If
     End Sub
 
-    Function GetContactPublishMethod(ByVal ContactID As System.Guid, ByVal DocumentKey As String) As Models.tblContactPublishProfile
+    Function GetContactPublishMethod(ByVal ContactID As System.Guid, ByVal DocumentKey As String) As DataObject.Models.tblContactPublishProfile
         Return Client.GetContactPublishMethod(Me.ConnectionKey, ContactID, DocumentKey)
     End Function
 

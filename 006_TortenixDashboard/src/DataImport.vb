@@ -1225,7 +1225,7 @@ Public Class DataImport
 		Return wb
 	End Function
 
-	Public ReadOnly Property tblActivityPlans As List(Of Models.tblActivityPlan)
+	Public ReadOnly Property tblActivityPlans As List(Of DataObject.Models.tblActivityPlan)
 		Get
 			Return m_dsActivityPlans
 		End Get
@@ -1240,6 +1240,6 @@ Public Class DataImport
 
 	End Function
 
-	Private m_dsActivityPlans As List(Of Models.tblActivityPlan)
+	Private m_dsActivityPlans As List(Of DataObject.Models.tblActivityPlan)
 
 End Class

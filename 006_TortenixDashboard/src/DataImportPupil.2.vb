@@ -84,27 +84,27 @@ Public Class DataImportPupil
     ''' <summary>
     ''' No As clause, so these lookup builders return Object and fill only the description fields.
     ''' </summary>
-    Function createKeyStageLookup(tblKeyStage As Models.tblKeyStage)
+    Function createKeyStageLookup(tblKeyStage As DataObject.Models.tblKeyStage)
         Dim tblLookup As New Tortenix.DataObject.dtoKeyStageLookup
         tblLookup.KeyStageDsc = tblKeyStage.KeyStageDsc
         Return tblLookup
     End Function
 
-    Function createYearGroupLookup(tblYearGroup As Models.tblYearGroup)
+    Function createYearGroupLookup(tblYearGroup As DataObject.Models.tblYearGroup)
         Dim tblLookup As New Tortenix.DataObject.dtoYearGroupLookup
         tblLookup.YearGroupDsc = tblYearGroup.YearGroupDsc
         tblLookup.YearGroupNo = tblYearGroup.YearGroupNo
         Return tblLookup
     End Function
 
-    Function createPupilOnlyGroupLookup(tblPupilOnlyGroup As Models.tblPupilOnlyGroup)
+    Function createPupilOnlyGroupLookup(tblPupilOnlyGroup As DataObject.Models.tblPupilOnlyGroup)
         Dim tblLookup As New Tortenix.DataObject.dtoPupilOnlyGroupLookup
         tblLookup.PupilOnlyGroupDsc = tblPupilOnlyGroup.PupilOnlyGroupDsc
         tblLookup.PupilOnlyGroupNotes = tblPupilOnlyGroup.PupilOnlyGroupNotes
         Return tblLookup
     End Function
 
-    Function createPupilLookup(tblPupil As Models.tblPupil)
+    Function createPupilLookup(tblPupil As DataObject.Models.tblPupil)
         Dim tblLookup As New Tortenix.DataObject.dtoPupilLookup
         tblLookup.PupilFullName = tblPupil.getFullName
 
@@ -158,7 +158,7 @@ Public Class DataImportPupil
                 End If
             Next
             If KeyStageExists = False Then
-                Dim newKeyStage As Models.tblKeyStage = DirectCast(DataImportCommon.setKeyStage(row), Models.tblKeyStage)
+                Dim newKeyStage As DataObject.Models.tblKeyStage = DirectCast(DataImportCommon.setKeyStage(row), DataObject.Models.tblKeyStage)
                 ' The description is taken from the row after setKeyStage, replacing any value it
                 ' set.
                 newKeyStage.KeyStageDsc = row.Item("KeyStageDescription")
@@ -174,7 +174,7 @@ Public Class DataImportPupil
                 End If
             Next
             If YearGroupExists = False Then
-                Dim newYearGroup As Models.tblYearGroup = DirectCast(DataImportCommon.setYearGroup(row), Models.tblYearGroup)
+                Dim newYearGroup As DataObject.Models.tblYearGroup = DirectCast(DataImportCommon.setYearGroup(row), DataObject.Models.tblYearGroup)
                 ' The description is taken from the row after setYearGroup, replacing any value it
                 ' set.
                 newYearGroup.YearGroupDsc = row.Item("YearGroupDescription")
@@ -190,7 +190,7 @@ Public Class DataImportPupil
                 End If
             Next
             If pupilOnlyGroupExists = False Then
-                Dim newPupilonlyGroup As Models.tblPupilOnlyGroup = DirectCast(DataImportCommon.setPupilOnlyGroup(row), Models.tblPupilOnlyGroup)
+                Dim newPupilonlyGroup As DataObject.Models.tblPupilOnlyGroup = DirectCast(DataImportCommon.setPupilOnlyGroup(row), DataObject.Models.tblPupilOnlyGroup)
                 ' The description is taken from the row after setPupilOnlyGroup, replacing any
                 ' value it set.
                 newPupilonlyGroup.PupilOnlyGroupDsc = row.Item("PupilOnlyGroupDescription")
@@ -201,7 +201,7 @@ Public Class DataImportPupil
             End If
             ' Matches on surname and first name only, so a second pupil with the same names is
             ' skipped and reported, not inserted.
-            Dim existingPupil As Models.tblPupil
+            Dim existingPupil As DataObject.Models.tblPupil
             Using _Pupil As New Pupil(m_ConnectionKey)
                 Dim addCmd As ProxyParam = New ProxyParam("PupilSurname", row.Item("PupilSurname"))
                 addCmd.AddParam(New ProxyParam("PupilFirstName", row.Item("PupilFirstName")))
@@ -209,7 +209,7 @@ Public Class DataImportPupil
 
             End Using
             If existingPupil Is Nothing Then
-                Dim InsertPupil As Models.tblPupil = DirectCast(DataImportCommon.setPupil(row), Models.tblPupil)
+                Dim InsertPupil As DataObject.Models.tblPupil = DirectCast(DataImportCommon.setPupil(row), DataObject.Models.tblPupil)
                 Using _Pupil As New Pupil(m_ConnectionKey)
                     _Pupil.UpdatePupil(_updateContext, InsertPupil)
                     ' Counted one pupil at a time, only for inserted rows.

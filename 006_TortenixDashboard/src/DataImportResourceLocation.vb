@@ -20,7 +20,7 @@ Public Class DataImportResourceLocation
     ''' <summary>
     ''' No As clause, so this returns Object with only the description filled.
     ''' </summary>
-    Function createResourceLocationLookup(tblResourceLocation As Models.tblResourceLocation)
+    Function createResourceLocationLookup(tblResourceLocation As DataObject.Models.tblResourceLocation)
         Dim tblLookup As New Tortenix.DataObject.dtoResourceLocationLookup
         tblLookup.ResourceLocationDsc = tblResourceLocation.ResourceLocationDsc
         Return tblLookup

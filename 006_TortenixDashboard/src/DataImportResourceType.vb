@@ -27,14 +27,14 @@ Public Class DataImportResourceType
     ''' No As clause, so these lookup builders return Object. Only the description, type and parent
     ''' key are filled; the other text fields are set to "".
     ''' </summary>
-    Function createResourceCategoryLookup(tblResourceCategory As Models.tblResourceCategory)
+    Function createResourceCategoryLookup(tblResourceCategory As DataObject.Models.tblResourceCategory)
         Dim tblLookup As New Tortenix.DataObject.dtoResourceCategoryLookup
         tblLookup.ResourceCategoryDsc = tblResourceCategory.ResourceCategoryDsc
         tblLookup.ResourceCategoryType = tblResourceCategory.ResourceCategoryType
         Return tblLookup
     End Function
 
-    Function createResourceGroupLookup(tblResourceGroup As Models.tblResourceGroup)
+    Function createResourceGroupLookup(tblResourceGroup As DataObject.Models.tblResourceGroup)
         Dim tblLookup As New Tortenix.DataObject.dtoResourceGroupLookup
         tblLookup.ResourceGroupDsc = tblResourceGroup.ResourceGroupDsc
         tblLookup.ResourceCategoryDsc = ""
@@ -44,7 +44,7 @@ Public Class DataImportResourceType
         Return tblLookup
     End Function
 
-    Function createResourcetypeLookup(tblResourceType As Models.tblResourceType)
+    Function createResourcetypeLookup(tblResourceType As DataObject.Models.tblResourceType)
         Dim tblLookup As New Tortenix.DataObject.dtoResourceTypeLookup
         tblLookup.ResourceTypeDsc = tblResourceType.ResourceTypeDsc
         tblLookup.ResourceGroupDsc = ""

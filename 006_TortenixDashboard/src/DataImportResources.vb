@@ -202,7 +202,7 @@ Public Class DataImportResources
                 Next
 
                 If Not existingResource Then
-                    addResource = DirectCast(DataImportCommon.setResoureDetails(row), Models.tblResource)
+                    addResource = DirectCast(DataImportCommon.setResoureDetails(row), DataObject.Models.tblResource)
                     ' Set after setResoureDetails, so these values replace whatever it filled in.
                     addResource.ResourceType = IIf(row.Item("ResourceType") Is Nothing, Nothing, row.Item("ResourceType"))
                     If useResourceLocation Then

@@ -78,7 +78,7 @@ Public Class DataImportWaitingList
             processProgressReporter.SetProgress("Importing Pupil Waiting List", Count, DTDataImport.Rows.Count)
             Count += 1
 
-            Dim Teacher As New Models.tblTeacher
+            Dim Teacher As New DataObject.Models.tblTeacher
             'Look for teacher
             Using dacT As New Teacher(m_ConnectionKey)
                 Teacher = dacT.GetTeacherByName(dr("teachertitle"), dr("teacherfirstname"), dr("teacherlastname"))
@@ -87,12 +87,12 @@ Public Class DataImportWaitingList
             If Not Teacher Is Nothing Then TeacherID = Teacher.TeacherID
 
             Dim VenueName As String = dr("venuename")
-            Dim Contact As Models.tblContact = Nothing
+            Dim Contact As DataObject.Models.tblContact = Nothing
 
             'Get the Centre
-            Dim Centre As Models.tblCentre
+            Dim Centre As DataObject.Models.tblCentre
             'Get the School
-            Dim School As Models.tblSchool
+            Dim School As DataObject.Models.tblSchool
 
             Using CentreDac As New Centre(m_ConnectionKey)
                 Using ContactFac As New Contact(m_ConnectionKey)
@@ -115,13 +115,13 @@ Public Class DataImportWaitingList
             End Using
 
             'Get Pupil
-            Dim Pupil As Models.tblPupil
+            Dim Pupil As DataObject.Models.tblPupil
             Using PupilFactory As New Pupil(m_ConnectionKey)
                 Pupil = PupilFactory.GetPupilByNameDOB(dr("PupilFirstName"), dr("PupilLastName"), dr("PupilDOB"))
             End Using
 
             'Get payer
-            Dim Debtor As New Models.tblDebtor
+            Dim Debtor As New DataObject.Models.tblDebtor
             Using DebtorFactory As New Debtor(m_ConnectionKey)
                 ' A non-blank account number takes priority. Only when it is blank does matching
                 ' fall back to name and address. A DBNull column reads as "" through ToString.
@@ -135,7 +135,7 @@ Public Class DataImportWaitingList
                 End If
             End Using
 
-            Dim Activity As New Models.tblActivity
+            Dim Activity As New DataObject.Models.tblActivity
             Using activityDac As New Activity(m_ConnectionKey)
                 Activity = activityDac.GetActivityByDescription(dr("Activity"), dr("ActivityGroupDsc"))
 
@@ -157,7 +157,7 @@ Public Class DataImportWaitingList
             ' Same rule as StartAssessment: "0" or blank leaves Remission null.
             If dr("Remission").ToString <> "0" AndAlso dr("Remission").ToString <> "" Then Remission = dr("Remission")
 
-            Dim tblPupilWaiting As New Models.tblPupilWaitingList
+            Dim tblPupilWaiting As New DataObject.Models.tblPupilWaitingList
             tblPupilWaiting.PupilID = Pupil.PupilID
             tblPupilWaiting.Debtor = Debtor.Debtor
             tblPupilWaiting.ApplicationDate = dr("applicationdate")

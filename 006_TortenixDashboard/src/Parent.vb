@@ -63,7 +63,7 @@ Public Class Parent
 
     End Function
 
-    Public Sub UpdateParent(UpdateContext As UpdateContext, tblParent As Models.tblParent)
+    Public Sub UpdateParent(UpdateContext As UpdateContext, tblParent As DataObject.Models.tblParent)
 
         ' A change made only to the linked contact also triggers the save, not just a change to
         ' the parent record.
@@ -78,9 +78,9 @@ Public Class Parent
 
     End Sub
 
-    Public Sub UpdateParentList(UpdateContext As UpdateContext, listParent As List(Of Models.tblParent))
+    Public Sub UpdateParentList(UpdateContext As UpdateContext, listParent As List(Of DataObject.Models.tblParent))
 
-        Dim changelist As List(Of Models.tblParent)
+        Dim changelist As List(Of DataObject.Models.tblParent)
 
         ' Only changed parents are sent and then accepted. If none changed, the service is still
         ' called, with an empty list.
@@ -88,7 +88,7 @@ Public Class Parent
 
         Client.UpdateParentList(ConnectionKey, UpdateContext, changelist)
 
-        For Each parentObject As Models.tblParent In changelist
+        For Each parentObject As DataObject.Models.tblParent In changelist
             parentObject.AcceptAllChanges()
         Next
 
@@ -98,7 +98,7 @@ Public Class Parent
     ''' Returns the first failing message, or "" when every check passes. An individual needs a last
     ''' name; any other contact needs a ContactName.
     ''' </summary>
-    Public Function ValidateParent(tblParent As Models.tblParent)
+    Public Function ValidateParent(tblParent As DataObject.Models.tblParent)
 
         If tblParent.tblContact.Individual Then
 

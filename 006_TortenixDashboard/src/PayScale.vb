@@ -30,7 +30,7 @@ Public Class PayScale
         Return address
     End Function
 
-    Public Function GetPayScale(PayScale As System.Guid) As Models.tblPayScale
+    Public Function GetPayScale(PayScale As System.Guid) As DataObject.Models.tblPayScale
         Try
 
             Dim retval As tblPayScale

@@ -32,7 +32,7 @@ Public Class Payslip
         Return address
     End Function
 
-    Public Function GetPayslip(TransId As System.Guid) As Models.tblPayslip
+    Public Function GetPayslip(TransId As System.Guid) As DataObject.Models.tblPayslip
 
         Dim Retval As New tblPayslip
 
@@ -42,7 +42,7 @@ Public Class Payslip
 
     End Function
 
-    Public Function GetPayslipByRef(Ref As String) As Models.tblPayslip
+    Public Function GetPayslipByRef(Ref As String) As DataObject.Models.tblPayslip
 
         Dim Retval As New tblPayslip
 
@@ -52,12 +52,12 @@ Public Class Payslip
 
     End Function
 
-    Public Function GetPayslipLine(TransLineID As System.Guid) As Models.tblPayslipLine
+    Public Function GetPayslipLine(TransLineID As System.Guid) As DataObject.Models.tblPayslipLine
         Return Client.GetPayslipLine(ConnectionKey, TransLineID)
 
     End Function
 
-    Public Function UpdatePayslip(UpdateContext As UpdateContext, tblPaySlip As Models.tblPayslip)
+    Public Function UpdatePayslip(UpdateContext As UpdateContext, tblPaySlip As DataObject.Models.tblPayslip)
 
         If tblPaySlip.HasChanges Then
             Client.UpdatePayslip(ConnectionKey, UpdateContext, tblPaySlip)
@@ -67,7 +67,7 @@ Public Class Payslip
 
     End Function
 
-    Public Function UpdatePayslipWithLedgerAllocations(UpdateContext As UpdateContext, tblPaySlip As Models.tblPayslip, tblLedgerAllocationList As List(Of tblLedgerAllocation))
+    Public Function UpdatePayslipWithLedgerAllocations(UpdateContext As UpdateContext, tblPaySlip As DataObject.Models.tblPayslip, tblLedgerAllocationList As List(Of tblLedgerAllocation))
 
         Dim changelist As List(Of tblLedgerAllocation)
 

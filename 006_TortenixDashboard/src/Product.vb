@@ -30,19 +30,19 @@ Public Class Product
 
     End Function
 
-    Public Function GetProductGroup(ProductGroup As System.Guid) As Models.tblProductGroup
+    Public Function GetProductGroup(ProductGroup As System.Guid) As DataObject.Models.tblProductGroup
 
         Return Client.GetProductGroup(ConnectionKey, ProductGroup)
 
     End Function
 
-    Public Function GetProduct(Product As System.Guid) As Models.tblProduct
+    Public Function GetProduct(Product As System.Guid) As DataObject.Models.tblProduct
 
         Return Client.GetProduct(ConnectionKey, Product)
 
     End Function
 
-    Public Sub UpdateProductGroup(UpdateContext As UpdateContext, tblProductGroup As Models.tblProductGroup)
+    Public Sub UpdateProductGroup(UpdateContext As UpdateContext, tblProductGroup As DataObject.Models.tblProductGroup)
 
         ' The service is called only when the group has changes. Accepting them after the call
         ' means a failed save throws first and keeps the pending changes.
@@ -53,7 +53,7 @@ Public Class Product
 
     End Sub
 
-    Public Sub UpdateProduct(UpdateContext As UpdateContext, tblProduct As Models.tblProduct)
+    Public Sub UpdateProduct(UpdateContext As UpdateContext, tblProduct As DataObject.Models.tblProduct)
 
         ' Same rule as for groups: no call without changes, and changes are accepted only after
         ' the service returns.

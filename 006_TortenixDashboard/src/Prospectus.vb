@@ -28,7 +28,7 @@ Public Class Prospectus
         Return address
     End Function
 
-    Public Function GetProspectu(Prospectu As System.Guid) As Models.tblProspectu
+    Public Function GetProspectu(Prospectu As System.Guid) As DataObject.Models.tblProspectu
 
         Dim retval As tblProspectu
         retval = Client.GetProspectu(ConnectionKey, Prospectu)
@@ -48,7 +48,7 @@ Public Class Prospectus
 
     End Sub
 
-    Public Function GetProspectusByContactID(ContactID As Guid) As List(Of Models.tblProspectu)
+    Public Function GetProspectusByContactID(ContactID As Guid) As List(Of DataObject.Models.tblProspectu)
 
         Dim retval As List(Of tblProspectu) = Nothing
         retval = New List(Of tblProspectu)(Client.GetProspectusByContactID(ConnectionKey, ContactID))

@@ -28,7 +28,7 @@ Public Class Provision
         Return address
     End Function
 
-    Public Function GetProvision(Provision As System.Guid) As Models.tblProvision
+    Public Function GetProvision(Provision As System.Guid) As DataObject.Models.tblProvision
 
         Dim retval As tblProvision
         retval = Client.GetProvision(ConnectionKey, Provision)
@@ -36,7 +36,7 @@ Public Class Provision
         Return retval
     End Function
 
-    Public Sub UpdateProvision(UpdateContext As UpdateContext, tblProvision As Models.tblProvision)
+    Public Sub UpdateProvision(UpdateContext As UpdateContext, tblProvision As DataObject.Models.tblProvision)
 
         ' Nothing is sent when the record has no changes.
         If tblProvision.HasChanges Then

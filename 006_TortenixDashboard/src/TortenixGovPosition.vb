@@ -27,7 +27,7 @@ Public Class TortenixGovPosition
         m_SchoolID = SchoolID
         CheckInitialised()
         ' The proxy lives only for this fetch; only the returned list is kept for binding.
-        Using parGov As New DataProxy.Governor1(Tortenix.CoreV4.Common.ConnectionKey)
+        Using parGov As New Governor1(Tortenix.CoreV4.Common.ConnectionKey)
             m_listGovPositions = parGov.GetSchoolPositions(SchoolID)
         End Using
         bsGovPositions.DataSource = m_listGovPositions

@@ -12,8 +12,8 @@ Public Class TortenixResourceHireLoan
     ''' Full hire records loaded, added or edited since Display; this whole list is what UpdateOK
     ''' saves.
     ''' </summary>
-    Private tblResourceHireLoanList As List(Of Models.tblResourceHireLoan)
-    Private tblPupilTuitionList As New List(Of Models.tblPupilTuition)
+    Private tblResourceHireLoanList As List(Of DataObject.Models.tblResourceHireLoan)
+    Private tblPupilTuitionList As New List(Of DataObject.Models.tblPupilTuition)
     ''' <summary>
     ''' IDs of resources with unreturned assignments in hires added or edited since Display. It is
     ''' handed to every frmResourceHireLoan opened here. Entries are only added, never removed.
@@ -22,8 +22,8 @@ Public Class TortenixResourceHireLoan
     Private listResourceHire As List(Of dtoResourceHireLoan)
 
     Private m_ContainerToolBarManager As UltraToolbarsManager
-    Private m_tblResource As Models.tblResource = Nothing
-    Private m_tblContact As Models.tblContact = Nothing
+    Private m_tblResource As DataObject.Models.tblResource = Nothing
+    Private m_tblContact As DataObject.Models.tblContact = Nothing
     Private m_HasChanges As Boolean = False
     Private m_CurrentHiresLoaded As Boolean
     Private m_FinishedHiresLoaded As Boolean
@@ -119,7 +119,7 @@ Public Class TortenixResourceHireLoan
             GetResourceHireLoanByContact()
         End If
         SetRibbon()
-        tblResourceHireLoanList = New List(Of Models.tblResourceHireLoan)
+        tblResourceHireLoanList = New List(Of DataObject.Models.tblResourceHireLoan)
 
         ResourcesMadeNonAvailableInMemoryList = New List(Of Guid)
         RefreshGridFilter()
@@ -131,7 +131,7 @@ Public Class TortenixResourceHireLoan
     ''' <summary>
     ''' For a resource card: the grid shows a single band and the history toggle is not offered.
     ''' </summary>
-    Public Sub Display(ByVal FunctionKey As String, ByVal tblResource As Models.tblResource)
+    Public Sub Display(ByVal FunctionKey As String, ByVal tblResource As DataObject.Models.tblResource)
         m_FunctionKey = FunctionKey
 
         RecordCardType = "R"
@@ -145,7 +145,7 @@ Public Class TortenixResourceHireLoan
     ''' For contact cards; SetRibbon handles "P", "S", "C", "G", "T" and "D". Passing "R" here
     ''' leaves m_tblResource unset while the resource branches read it.
     ''' </summary>
-    Public Sub Display(ByVal FunctionKey As String, ByVal tblContact As Models.tblContact, ByVal RecordCardTypeChar As String)
+    Public Sub Display(ByVal FunctionKey As String, ByVal tblContact As DataObject.Models.tblContact, ByVal RecordCardTypeChar As String)
 
         m_FunctionKey = FunctionKey
         m_tblContact = tblContact
@@ -162,7 +162,7 @@ Public Class TortenixResourceHireLoan
 
         If m_HasChanges Then
             Try
-                Using oActor As New DataProxy.ResourceHireLoan(CoreV4.Common.ConnectionKey)
+                Using oActor As New ResourceHireLoan(CoreV4.Common.ConnectionKey)
                     oActor.UpdateResourceHireLoans(UpdateContext, tblResourceHireLoanList)
                 End Using
                 For Each oPupilTuition In tblPupilTuitionList
@@ -183,7 +183,7 @@ Public Class TortenixResourceHireLoan
 
     Private Sub GetResourceHireLoanByResource()
 
-        Using oHireActor As New DataProxy.ResourceHireLoan(CoreV4.Common.ConnectionKey)
+        Using oHireActor As New ResourceHireLoan(CoreV4.Common.ConnectionKey)
             listResourceHire = oHireActor.GetResourceHireLoanSummaryByResource(m_tblResource.ResourceID)
         End Using
 
@@ -199,14 +199,14 @@ Public Class TortenixResourceHireLoan
         If CurrentHiresOnly Then
             If m_CurrentHiresLoaded = False Then
 
-                Using oHireActor As New DataProxy.ResourceHireLoan(CoreV4.Common.ConnectionKey)
+                Using oHireActor As New ResourceHireLoan(CoreV4.Common.ConnectionKey)
                     listResourceHire = oHireActor.GetResourceHireLoanSummaryByContact(m_tblContact.ContactID, True, False)
                 End Using
             End If
         Else
 
             If m_CurrentHiresLoaded = False Then
-                Using oHireActor As New DataProxy.ResourceHireLoan(CoreV4.Common.ConnectionKey)
+                Using oHireActor As New ResourceHireLoan(CoreV4.Common.ConnectionKey)
                     listResourceHire = oHireActor.GetResourceHireLoanSummaryByContact(m_tblContact.ContactID, False, True)
                 End Using
             End If
@@ -237,7 +237,7 @@ Public Class TortenixResourceHireLoan
             If ConfirmResult = MsgBoxResult.Ok Then
                 ' Loading puts the record into the save cache so that the deletion marked below is
                 ' sent.
-                Dim otblResourceHireLoan As Models.tblResourceHireLoan = CheckResourceHireLoanLoaded(oHire.HireID)
+                Dim otblResourceHireLoan As DataObject.Models.tblResourceHireLoan = CheckResourceHireLoanLoaded(oHire.HireID)
                 If RecordCardType = "R" Then
 
                     Dim ResourceOnHire As Boolean = otblResourceHireLoan.tblResourceHireLoanRequirements.SelectMany(Function(O) O.tblResourceHireLoanAssignments).Any(Function(O) O.ResourceID = m_tblResource.ResourceID AndAlso O.DateReturned.HasValue = False)
@@ -249,7 +249,7 @@ Public Class TortenixResourceHireLoan
                 ' The grid is bound to a filtered copy, so the item is taken out of the source
                 ' list and the filter rebuilt.
                 listResourceHire.Remove(oHire)
-                Models.ObjectWithChangeTrackerExtensions.MarkAllAsDeleted(otblResourceHireLoan)
+                DataObject.Models.ObjectWithChangeTrackerExtensions.MarkAllAsDeleted(otblResourceHireLoan)
                 RefreshGridFilter()
                 SetModified()
             End If
@@ -387,7 +387,7 @@ Public Class TortenixResourceHireLoan
                         'Get the resource hire loan requirement summary
                         If oHire.ResourceHireLoanRequirements Is Nothing OrElse oHire.ResourceHireLoanRequirements.Count = 0 Then
                             Dim olist As New List(Of dtoResourceHireLoanRequirement)
-                            Using oActor As New DataProxy.ResourceHireLoan(CoreV4.Common.ConnectionKey)
+                            Using oActor As New ResourceHireLoan(CoreV4.Common.ConnectionKey)
                                 olist = oActor.GetResourceHireLoanRequirementSummary(oHire.HireID)
                             End Using
                             oHire.ResourceHireLoanRequirements = olist
@@ -449,7 +449,7 @@ Public Class TortenixResourceHireLoan
                 ' Also places the record in the save cache if it was not there yet.
                 Dim otblResourceHireLoan = CheckResourceHireLoanLoaded(oHire.HireID)
                 'Make a copy for editing
-                Dim otblResourceHireLoanCopy = DirectCast(otblResourceHireLoan.Clone, Models.tblResourceHireLoan)
+                Dim otblResourceHireLoanCopy = DirectCast(otblResourceHireLoan.Clone, DataObject.Models.tblResourceHireLoan)
 
                 If otblResourceHireLoanCopy.tblResourceHireLoanRequirements.Count = 0 Then
                     CoreV4.CoreFunctions.ShowMessage("The resource hire is missing a resource hire loan requirement and therefore cannot be edited", "Unable to Edit Hire")
@@ -471,7 +471,7 @@ Public Class TortenixResourceHireLoan
                             For Each otblPupil In oForm.m_tblPupilTuitionListToBeUpdated
                                 tblPupilTuitionList.Add(otblPupil)
                             Next
-                            Dim otblAssignment As Models.tblResourceHireLoanAssignment = Nothing
+                            Dim otblAssignment As DataObject.Models.tblResourceHireLoanAssignment = Nothing
                             If RecordCardType = "R" Then
 
 
@@ -569,7 +569,7 @@ Public Class TortenixResourceHireLoan
             Dim oHire As dtoResourceHireLoan = DirectCast(row.ListObject, dtoResourceHireLoan)
 
             If Not oHire Is Nothing Then
-                Dim otblResourceHireLoan As Models.tblResourceHireLoan = CheckResourceHireLoanLoaded(oHire.HireID)
+                Dim otblResourceHireLoan As DataObject.Models.tblResourceHireLoan = CheckResourceHireLoanLoaded(oHire.HireID)
                 If otblResourceHireLoan.PupilID.HasValue Then
                     Return otblResourceHireLoan.PupilID
                 Else
@@ -617,7 +617,7 @@ Public Class TortenixResourceHireLoan
     ''' Child rows are rebuilt from scratch, so the target's requirement list must not be Nothing.
     ''' ActivityRateID takes the record's ActivityRate value.
     ''' </summary>
-    Private Sub CopytblResourceHireLoanToDtoResourceHireLoan(ByVal tblResourceHireLoan As Models.tblResourceHireLoan, ByVal dtoResourceHireLoan As dtoResourceHireLoan)
+    Private Sub CopytblResourceHireLoanToDtoResourceHireLoan(ByVal tblResourceHireLoan As DataObject.Models.tblResourceHireLoan, ByVal dtoResourceHireLoan As dtoResourceHireLoan)
 
         dtoResourceHireLoan.DatePrintHireAgreement = tblResourceHireLoan.DatePrintHireAgreement
         dtoResourceHireLoan.DateSignedHireAgreement = tblResourceHireLoan.DateSignedHireAgreement
@@ -694,9 +694,9 @@ Public Class TortenixResourceHireLoan
 
 
         If ofrmResourceHireLoan.HasChanges Then
-            Dim otblResourceHireLoan As Models.tblResourceHireLoan = ofrmResourceHireLoan.tblResourceHireLoan
+            Dim otblResourceHireLoan As DataObject.Models.tblResourceHireLoan = ofrmResourceHireLoan.tblResourceHireLoan
 
-            Dim otblAssignment As Models.tblResourceHireLoanAssignment = Nothing
+            Dim otblAssignment As DataObject.Models.tblResourceHireLoanAssignment = Nothing
             If RecordCardType = "R" Then
 
                 otblAssignment = otblResourceHireLoan.tblResourceHireLoanRequirements.SelectMany(Function(O) O.tblResourceHireLoanAssignments).Where(Function(O) O.ResourceID = m_tblResource.ResourceID).OrderByDescending(Function(O) O.DateProvided).FirstOrDefault
@@ -819,12 +819,12 @@ Public Class TortenixResourceHireLoan
     ''' record cached here is sent by UpdateOK, including ones only opened for viewing or
     ''' double-clicked. The list holds at most one record per HireID.
     ''' </summary>
-    Private Function CheckResourceHireLoanLoaded(ByVal HireID As Guid) As Models.tblResourceHireLoan
+    Private Function CheckResourceHireLoanLoaded(ByVal HireID As Guid) As DataObject.Models.tblResourceHireLoan
 
         Dim otblResourceHireLoan = tblResourceHireLoanList.SingleOrDefault(Function(O) O.HireID = HireID)
 
         If otblResourceHireLoan Is Nothing Then
-            Using oActor As New DataProxy.ResourceHireLoan(CoreV4.Common.ConnectionKey)
+            Using oActor As New ResourceHireLoan(CoreV4.Common.ConnectionKey)
                 otblResourceHireLoan = oActor.GetResourceHireLoan(HireID)
             End Using
             tblResourceHireLoanList.Add(otblResourceHireLoan)

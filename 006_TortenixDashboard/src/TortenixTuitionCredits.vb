@@ -14,9 +14,9 @@ Public Class TortenixTuitionCredits
     Private m_ContainerToolBarManager As Infragistics.Win.UltraWinToolbars.UltraToolbarsManager
     Private m_listPupilTuitionCredit As List(Of DataObject.Models.tblPupilTuitionCredit)
 
-    Private m_listDLInvoice As New List(Of Models.tblDLInvoice)
-    Private m_listPayslip As New List(Of Models.tblPayslip)
-    Private m_listLedgerAllocation As New List(Of Models.tblLedgerAllocation)
+    Private m_listDLInvoice As New List(Of DataObject.Models.tblDLInvoice)
+    Private m_listPayslip As New List(Of DataObject.Models.tblPayslip)
+    Private m_listLedgerAllocation As New List(Of DataObject.Models.tblLedgerAllocation)
     Private m_Debtor As Guid
     Private m_FunctionKey As String
     Private m_dtoPupilNameLookupList As List(Of DataObject.dtoPupilNameLookup)
@@ -124,8 +124,8 @@ Public Class TortenixTuitionCredits
 
 
         Try
-            Dim _tblDLInvoice As New Models.tblDLInvoice
-            Dim _tblDLInvoiceLine As New Models.tblDLInvoiceLine
+            Dim _tblDLInvoice As New DataObject.Models.tblDLInvoice
+            Dim _tblDLInvoiceLine As New DataObject.Models.tblDLInvoiceLine
             _tblDLInvoice.Debtor = m_Debtor
 
             'Set up the Invoice Header
@@ -187,11 +187,11 @@ Public Class TortenixTuitionCredits
             _tblDLInvoiceLine.ActivityRate = tblPupilTuitionCredit.ActivityRate
 
 
-            Dim _tblPayslipLine As New Models.tblPayslipLine
+            Dim _tblPayslipLine As New DataObject.Models.tblPayslipLine
             _tblDLInvoice.tblDLInvoiceLines.Add(_tblDLInvoiceLine)
 
             'Set up the Payslip Header
-            Dim _tblPayslip As New Models.tblPayslip
+            Dim _tblPayslip As New DataObject.Models.tblPayslip
             _tblPayslip.TransID = _tblDLInvoice.TransID
             _tblPayslip.TransDate = Date.Now
             _tblPayslip.Ref = ""
@@ -215,7 +215,7 @@ Public Class TortenixTuitionCredits
             tblPupilTuitionCredit.ReceiptLine = _tblPayslipLine.TransLineId
 
             'Set up the Ledger Allocation
-            Dim _tblLedgerAllocation As New Models.tblLedgerAllocation
+            Dim _tblLedgerAllocation As New DataObject.Models.tblLedgerAllocation
             _tblLedgerAllocation.DebitTransID = _tblDLInvoice.TransID
             _tblLedgerAllocation.DebitTransLineID = _tblDLInvoiceLine.TransLineID
             _tblLedgerAllocation.DebitTransType = 110 'DLInvoice
@@ -237,7 +237,7 @@ Public Class TortenixTuitionCredits
             m_listPupilTuitionCredit.Add(tblPupilTuitionCredit)
             ' Credits marked Deleted are left out of the grid but stay in
             ' m_listPupilTuitionCredit, so they are still sent on save.
-            bsPupilTuitionCredits.DataSource = (From _tblPupilTuitionCredit In m_listPupilTuitionCredit Where _tblPupilTuitionCredit.ChangeTracker.State <> Models.ObjectState.Deleted Order By _tblPupilTuitionCredit.DateCreated).ToList
+            bsPupilTuitionCredits.DataSource = (From _tblPupilTuitionCredit In m_listPupilTuitionCredit Where _tblPupilTuitionCredit.ChangeTracker.State <> DataObject.Models.ObjectState.Deleted Order By _tblPupilTuitionCredit.DateCreated).ToList
 
             dgTuitionCredits.DataSource = bsPupilTuitionCredits
             ' The list is rebuilt rather than edited in place, so the grid has to be rebound to

@@ -15,7 +15,7 @@ Public Class TortenixUserAccess
     Public Event UserAccessModified()
 
     Private m_OwnertblContact As Tortenix.DataObject.Models.tblContact
-    Private m_CustomerAssociationModel As Models.CustomerAssociationModel = Nothing
+    Private m_CustomerAssociationModel As Tortenix.Models.CustomerAssociationModel = Nothing
     Private m_ZendevioContactModel As Zendevio.Models.ZendevioContactModel = Nothing
     Private m_LiveAccessEnabled As Boolean = False
     Private Property LiveAccessEnabled As Boolean

@@ -47,7 +47,7 @@ Public Class frmActivityClassification
                 ' This positions the caller's lookup on this ID so UpdateOK can later edit
                 ' LKbm.Current in place.
                 SyncLookupView(ID)
-                Using ObjMngr As New DataProxy.ActivityClassification(ConnectionKey)
+                Using ObjMngr As New ActivityClassification(ConnectionKey)
                     tblActivityClassification = ObjMngr.GetActivityClassification(ID)
                 End Using
 
@@ -82,7 +82,7 @@ Public Class frmActivityClassification
     End Sub
 
     Public Overrides Function ValidateData() As String
-        Using phwActivityClassifications As New DataProxy.ActivityClassification(ConnectionKey)
+        Using phwActivityClassifications As New ActivityClassification(ConnectionKey)
             ' This checks the model rather than the text box, so edits count only after UpdateData
             ' copies them in.
             Return phwActivityClassifications.ValidateActivityClassification(tblActivityClassification)
@@ -116,7 +116,7 @@ Public Class frmActivityClassification
                 ' its position events, and the net effect leaves the current row where it was.
                 LKbm.Position -= 1
             End If
-            Using phwActivityClassification As New DataProxy.ActivityClassification(ConnectionKey)
+            Using phwActivityClassification As New ActivityClassification(ConnectionKey)
                 phwActivityClassification.UpdateActivityClassification(UpdateContext, tblActivityClassification)
             End Using
             Modified = False

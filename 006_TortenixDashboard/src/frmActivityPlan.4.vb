@@ -33,7 +33,7 @@ Partial Public Class frmActivityPlan
 
         If chkEndDate.Checked Then
             For Each row As Infragistics.Win.UltraWinGrid.UltraGridRow In dgProvision.Rows
-                Dim Provis As Models.tblProvision = row.ListObject
+                Dim Provis As DataObject.Models.tblProvision = row.ListObject
                 ' A provision that starts on the plan end date itself passes; only later starts
                 ' are rejected.
                 If Provis.StartDate > dtpEndDate.Value Then
@@ -349,7 +349,7 @@ Partial Public Class frmActivityPlan
                     .Status = 6
                 End If
 
-                Dim tblSchedule As New Models.tblSchedule
+                Dim tblSchedule As New DataObject.Models.tblSchedule
                 tblSchedule.Provision = Provision.Provision
                 tblSchedule.NoOfSessions = Row.Cells("NoOfSessions").Value
                 tblSchedule.Duration = Row.Cells("SessionDuration").Value

@@ -85,7 +85,7 @@ Public Class frmAuditLog
         Dim FromDate As Date = dtpToDate.Value
         FromDate = FromDate.AddDays(1)
 
-        Using oAudit As New Tortenix.DataProxy.AuditEntry(Tortenix.CoreV4.Common.ConnectionKey)
+        Using oAudit As New AuditEntry(Tortenix.CoreV4.Common.ConnectionKey)
             If (m_DisplayMode = displayMode.RecordCard) Then
 
                 BSAuditEntry.DataSource = oAudit.GetAuditEntries(userID, _

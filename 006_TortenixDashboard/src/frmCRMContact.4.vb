@@ -25,7 +25,7 @@ Partial Public Class frmCRMContact
         ' Child contacts come from association rows whose parent is this contact; each row gives
         ' its child contact.
         Dim listContactAssoc As New List(Of tblContactAssociation)
-        Using conContact As New Tortenix.DataProxy.Contact(Tortenix.CoreV4.Common.ConnectionKey)
+        Using conContact As New Contact(Tortenix.CoreV4.Common.ConnectionKey)
             listContactAssoc = conContact.GetContactAssociationsForParentContactRecord(m_tblContact.ContactID)
         End Using ' conContact
 
@@ -441,7 +441,7 @@ Partial Public Class frmCRMContact
     Private Sub dgOpportunity_DoubleClickRow(ByVal sender As System.Object, ByVal e As Infragistics.Win.UltraWinGrid.DoubleClickRowEventArgs) Handles dgOpportunity.DoubleClickRow
 
         Dim opt As New tblOpportunity
-        Using con As New DataProxy.Opportunity(Common.ConnectionKey)
+        Using con As New Opportunity(Common.ConnectionKey)
 
             opt = con.GetOpportunity(e.Row.Cells("Opportunity").Value)
 

@@ -61,7 +61,7 @@ Public Class frmCalculateDirectDebits
 
         If parameterFinance.DDBillingType.HasValue AndAlso parameterFinance.DDDepartment.HasValue AndAlso parameterFinance.DDLedgerCodeID.HasValue Then
 
-            Using objLedger As New Tortenix.DataProxy.Ledger(Common.ConnectionKey)
+            Using objLedger As New Ledger(Common.ConnectionKey)
                 Dim BillingType As Nullable(Of Guid)
                 ' For these two customer numbers, Nothing is passed instead of the selected
                 ' billing type to both the debtor lookup and the calculation.

@@ -50,7 +50,7 @@ Public Class frmContactSearch
     End Sub
 
     Private PayerFrm As New frmCRMContact(ContactCategoryEnum.Individual)
-    Private Delegate Sub dPayerChangeComplete(ByVal tblDebtor As Models.tblDebtor)
+    Private Delegate Sub dPayerChangeComplete(ByVal tblDebtor As DataObject.Models.tblDebtor)
 
 
     Public Sub New()

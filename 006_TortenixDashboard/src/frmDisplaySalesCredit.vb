@@ -24,14 +24,14 @@ Public Class frmDisplaySalesCredit
         Dim tblContact As New DataObject.Models.tblContact
 
         Dim td As DataObject.Models.tblDLCredit
-        Using dc As New DataProxy.DLCredit(Common.ConnectionKey)
+        Using dc As New DLCredit(Common.ConnectionKey)
             td = dc.GetDLCredit(TransId)
         End Using
 
         ' The contact is read only for a found credit; otherwise tblContact stays a new empty
         ' instance.
         If td IsNot Nothing Then
-            Using dc As New DataProxy.Contact(Common.ConnectionKey)
+            Using dc As New Contact(Common.ConnectionKey)
                 tblContact = dc.GetContact(td.Debtor)
             End Using
         End If

@@ -94,7 +94,7 @@ Public Class frmEmployee
             Try
                 SyncLookupView(ID)
 
-                Using objEmployee As New Tortenix.DataProxy.Employee(Common.ConnectionKey)
+                Using objEmployee As New Employee(Common.ConnectionKey)
                     tblEmployee = objEmployee.GetEmployee(ID)
                 End Using
 
@@ -110,7 +110,7 @@ Public Class frmEmployee
 
                 ' The contact is fetched with the same ID as the employee, so an employee and its
                 ' contact share one key.
-                Using objContact As New Tortenix.DataProxy.Contact(CoreV4.Common.ConnectionKey)
+                Using objContact As New Contact(CoreV4.Common.ConnectionKey)
                     tblEmployee.tblContact = objContact.GetContact(ID)
                 End Using
 
@@ -156,7 +156,7 @@ Public Class frmEmployee
     End Sub
 
     Public Overrides Function ValidateData() As String
-        Using der As New Tortenix.DataProxy.Employee(CoreV4.Common.ConnectionKey)
+        Using der As New Employee(CoreV4.Common.ConnectionKey)
             Return der.ValidateEmployee(tblEmployee)
         End Using
     End Function
@@ -189,7 +189,7 @@ Public Class frmEmployee
                 End If
             End If
 
-            Using objEmployee As New Tortenix.DataProxy.Employee(Common.ConnectionKey)
+            Using objEmployee As New Employee(Common.ConnectionKey)
                 objEmployee.UpdateEmployee(UpdateContext, tblEmployee)
             End Using
 

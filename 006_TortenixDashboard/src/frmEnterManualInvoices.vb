@@ -67,7 +67,7 @@ Public Class frmEnterManualInvoices
         'Set default Invoice Date and Payment Due Date
         'Add Ribbon Tab 
         'Merge Toolstrip with Ribbon
-        With Tortenix.DataProxy.ParameterFinance.tblParameterFinance(Tortenix.CoreV4.Common.ConnectionKey)
+        With ParameterFinance.tblParameterFinance(Tortenix.CoreV4.Common.ConnectionKey)
             ' The invoice set combo and its label are shown only when the finance parameters use
             ' invoice sets.
             If .UseInvoiceSets Then
@@ -88,7 +88,7 @@ Public Class frmEnterManualInvoices
             PaymentPeriod = .PaymentPeriod
         End With
 
-        With Tortenix.DataProxy.ParameterEducation.tblParameterEducation(Tortenix.CoreV4.Common.ConnectionKey)
+        With ParameterEducation.tblParameterEducation(Tortenix.CoreV4.Common.ConnectionKey)
             If Not .UseFunding Then
                 dgInvoice.DisplayLayout.Bands(0).Columns("Funding").Hidden = True
             End If
@@ -224,7 +224,7 @@ Public Class frmEnterManualInvoices
 
         Select Case e.Tool.Key
             Case "InvoiceLine_AddLine"
-                If Tortenix.DataProxy.ParameterFinance.tblParameterFinance(Tortenix.CoreV4.Common.ConnectionKey).VATCode IsNot Nothing Then
+                If ParameterFinance.tblParameterFinance(Tortenix.CoreV4.Common.ConnectionKey).VATCode IsNot Nothing Then
                     ' A new line takes whatever is currently selected in the hidden Charge
                     ' Category, Ledger Code and Department combos. With nothing selected it gets
                     ' Guid.Empty, which Valid rejects until the user picks a value.
@@ -233,7 +233,7 @@ Public Class frmEnterManualInvoices
                         .Funding = If(cbxFunding.Value, Guid.Empty),
                         .LedgerCodeID = If(cbxLedgerCode.Value, Guid.Empty),
                         .Department = If(cbxDepartment.Value, Guid.Empty),
-                        .VATCode = Tortenix.DataProxy.ParameterFinance.tblParameterFinance(Tortenix.CoreV4.Common.ConnectionKey).VATCode
+                        .VATCode = ParameterFinance.tblParameterFinance(Tortenix.CoreV4.Common.ConnectionKey).VATCode
                     }
                     tblDLInvoice.tblDLInvoiceLines.Add(NewLine)
                     AssignLineNos(tblDLInvoice)
@@ -286,7 +286,7 @@ Public Class frmEnterManualInvoices
             If optAccountType.Value = "S" Then .Debtor = cbxSchool.SelectedRow.Cells("ID").Value
 
             ' set invoice set Id to a default invoice set if the Use Invoice Set parameter is not set
-            If Tortenix.DataProxy.ParameterFinance.tblParameterFinance(Tortenix.CoreV4.Common.ConnectionKey).UseInvoiceSets Then
+            If ParameterFinance.tblParameterFinance(Tortenix.CoreV4.Common.ConnectionKey).UseInvoiceSets Then
                 .InvoiceSetId = cbxInvoiceSet.Value
             Else
                 If cbxInvoiceSet.Rows.Count = 0 Then Throw New Exception("No 'Default Invoice Set' record is available")

@@ -61,7 +61,7 @@ Partial Class frmEthnicGroup
         '
         'txtEthnicGroupDsc
         '
-        Me.PadlockExtender1.SetEnablePadlock(Me.txtEthnicGroupDsc, Tortenix.CoreV4.EnableType.[Boolean].None)
+        Me.PadlockExtender1.SetEnablePadlock(Me.txtEthnicGroupDsc, Tortenix.CoreV4.EnableType.Hidden)
         resources.ApplyResources(Me.txtEthnicGroupDsc, "txtEthnicGroupDsc")
         Me.txtEthnicGroupDsc.MaxLength = 50
         Me.txtEthnicGroupDsc.Name = "txtEthnicGroupDsc"
@@ -80,7 +80,7 @@ Partial Class frmEthnicGroup
         '
         'txtEMSCodes
         '
-        Me.PadlockExtender1.SetEnablePadlock(Me.txtEMSCodes, Tortenix.CoreV4.EnableType.[Boolean].None)
+        Me.PadlockExtender1.SetEnablePadlock(Me.txtEMSCodes, Tortenix.CoreV4.EnableType.Hidden)
         resources.ApplyResources(Me.txtEMSCodes, "txtEMSCodes")
         Me.txtEMSCodes.MaxLength = 50
         Me.txtEMSCodes.Name = "txtEMSCodes"

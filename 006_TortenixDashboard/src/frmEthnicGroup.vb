@@ -40,15 +40,15 @@ Public Class frmEthnicGroup
         If ID = Guid.Empty Then
             tblEthnicGroup = New tblEthnicGroup
             Me.Exists = False
-            Me.PadlockExtender1.SetEnablePadlock(Me.txtEthnicGroupDsc, Tortenix.CoreV4.EnableType.Boolean.Writable)
+            Me.PadlockExtender1.SetEnablePadlock(Me.txtEthnicGroupDsc, Tortenix.CoreV4.EnableType.Open)
         Else
             Try
                 SyncLookupView(ID)
-                Using lClient As New DataProxy.EthnicGroup(Common.ConnectionKey)
+                Using lClient As New EthnicGroup(Common.ConnectionKey)
                     tblEthnicGroup = lClient.GetEthnicGroup(ID)
                 End Using
                 Me.Exists = True
-                Me.PadlockExtender1.SetEnablePadlock(Me.txtEthnicGroupDsc, Tortenix.CoreV4.EnableType.Boolean.ReadOnly)
+                Me.PadlockExtender1.SetEnablePadlock(Me.txtEthnicGroupDsc, Tortenix.CoreV4.EnableType.Locked)
             Catch ex As Exception
                 Tortenix.CoreV4.CoreFunctions.ShowErrorMessage(ex.Message, "EthnicGroup")
                 ' The card is left without a record, and the function returns Guid.Empty.
@@ -73,7 +73,7 @@ Public Class frmEthnicGroup
     End Sub
 
     Public Overrides Function ValidateData() As String
-        Using lProxy As New Tortenix.DataProxy.EthnicGroup(Common.ConnectionKey)
+        Using lProxy As New EthnicGroup(Common.ConnectionKey)
             ' This checks the record, not the text boxes, so edits count only after UpdateData has
             ' copied them in.
             Return lProxy.ValidateEthnicGroup(tblEthnicGroup)
@@ -83,7 +83,7 @@ Public Class frmEthnicGroup
     Public Overrides Function UpdateOK() As Boolean
         Try
             If Me.CurDisplayType = CoreV4.formDisplayType.Update Then
-                If tblEthnicGroup.ChangeTracker.State <> Models.ObjectState.Unchanged Then
+                If tblEthnicGroup.ChangeTracker.State <> DataObject.Models.ObjectState.Unchanged Then
 
                     Dim lEth As dtoEthnicGroupLookup
                     ' An existing record edits the current lookup row, and a new one adds a row.
@@ -103,7 +103,7 @@ Public Class frmEthnicGroup
             End If
 
             ' The save runs even when the lookup row was not touched.
-            Using lProxy As New Tortenix.DataProxy.EthnicGroup(Common.ConnectionKey)
+            Using lProxy As New EthnicGroup(Common.ConnectionKey)
                 lProxy.UpdateEthnicGroup(Me.UpdateContext, tblEthnicGroup)
             End Using
 

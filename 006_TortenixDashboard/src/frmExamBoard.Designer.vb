@@ -55,7 +55,7 @@ Partial Class frmExamBoard
         '
         'txtExamBoardName
         '
-        Me.PadlockExtender1.SetEnablePadlock(Me.txtExamBoardName, Tortenix.CoreV4.EnableType.[Boolean].None)
+        Me.PadlockExtender1.SetEnablePadlock(Me.txtExamBoardName, Tortenix.CoreV4.EnableType.Hidden)
         Me.txtExamBoardName.Location = New System.Drawing.Point(155, 41)
         Me.txtExamBoardName.Name = "txtExamBoardName"
         Me.PadlockExtender1.SetPadlockMargin(Me.txtExamBoardName, 2)

@@ -35,16 +35,16 @@ Public Class frmExamBoard
             tblExamBoard = New tblExamBoard
             Me.Exists = False
 
-            Me.PadlockExtender1.SetEnablePadlock(Me.txtExamBoardName, Tortenix.CoreV4.EnableType.Boolean.Writable)
+            Me.PadlockExtender1.SetEnablePadlock(Me.txtExamBoardName, Tortenix.CoreV4.EnableType.Open)
         Else
             Try
                 SyncLookupView(ID)
-                Using lClient As New DataProxy.ExamBoard(Common.ConnectionKey)
+                Using lClient As New ExamBoard(Common.ConnectionKey)
                     tblExamBoard = lClient.GetExamBoard(ID)
                 End Using
                 Me.Exists = True
 
-                Me.PadlockExtender1.SetEnablePadlock(Me.txtExamBoardName, Tortenix.CoreV4.EnableType.Boolean.ReadOnly)
+                Me.PadlockExtender1.SetEnablePadlock(Me.txtExamBoardName, Tortenix.CoreV4.EnableType.Locked)
 
             Catch ex As Exception
                 Tortenix.CoreV4.CoreFunctions.ShowErrorMessage(ex.Message, "Exam Board")
@@ -79,7 +79,7 @@ Public Class frmExamBoard
             If Me.CurDisplayType = formDisplayType.Update Then
                 ' The lookup row is updated only in Update mode and only when the record has
                 ' changed. The save below runs either way.
-                If tblExamBoard.ChangeTracker.State <> Models.ObjectState.Unchanged Then
+                If tblExamBoard.ChangeTracker.State <> DataObject.Models.ObjectState.Unchanged Then
                     Dim lType As dtoExamBoardLookup
                     If Me.Exists Then
                         lType = LKbm.Current
@@ -96,7 +96,7 @@ Public Class frmExamBoard
                 End If
             End If
 
-            Using lClient As New DataProxy.ExamBoard(Common.ConnectionKey)
+            Using lClient As New ExamBoard(Common.ConnectionKey)
                 lClient.UpdateExamBoard(Me.UpdateContext, tblExamBoard)
             End Using
 

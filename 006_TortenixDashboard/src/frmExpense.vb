@@ -9,7 +9,7 @@ Imports Tortenix.DataObject.Models
 ''' </summary>
 Public Class frmExpense
     Inherits frmRecordCardBase
-    Private tblExpense As Models.tblExpense
+    Private tblExpense As DataObject.Models.tblExpense
 #Region "FormSetUp"
     Protected Overrides Sub SetFunctionKey()
         m_FunctionKey = "Expense"
@@ -41,7 +41,7 @@ Public Class frmExpense
 
         'Initialising a new expense
         If ID = Guid.Empty Then
-            tblExpense = New Models.tblExpense
+            tblExpense = New DataObject.Models.tblExpense
 
             Exists = False
             Padlockextender1.SetEnablePadlock(txtExpenseDsc, CoreV4.EnableType.Never)
@@ -64,7 +64,7 @@ Public Class frmExpense
 
         ' If no record comes back for the ID, the card falls back to a blank new record.
         If tblExpense Is Nothing Then
-            tblExpense = New Models.tblExpense
+            tblExpense = New DataObject.Models.tblExpense
             Exists = False
         End If
 

@@ -51,15 +51,15 @@ Partial Public Class frmExtractPupil
         ' sets.
         ComboLookup.LookupCourseModule(Me.cbxModule, Me.cbxCourse.Value)
 
-        Using oSchool As New Tortenix.DataProxy.School(CoreV4.Common.ConnectionKey)
+        Using oSchool As New School(CoreV4.Common.ConnectionKey)
             m_listSchoolLookup = oSchool.SchoolLookup(False)
         End Using
 
-        Using oCentre As New Tortenix.DataProxy.Centre(CoreV4.Common.ConnectionKey)
+        Using oCentre As New Centre(CoreV4.Common.ConnectionKey)
             m_listCentreLookup = oCentre.CentreLookup(False)
         End Using
 
-        Using oGroup As New Tortenix.DataProxy.Group(CoreV4.Common.ConnectionKey)
+        Using oGroup As New Group(CoreV4.Common.ConnectionKey)
             m_listGroupLookup = oGroup.GroupLookup(False)
 
             ' recordList is the list behind dgInclude through bsRecordSelect.
@@ -102,7 +102,7 @@ Partial Public Class frmExtractPupil
             Next
         End Using
 
-        Using oSubscription As New Tortenix.DataProxy.Subscription(CoreV4.Common.ConnectionKey)
+        Using oSubscription As New Subscription(CoreV4.Common.ConnectionKey)
             m_listSubscriptionLookup = oSubscription.SubscriptionLookup(False)
 
 
@@ -111,7 +111,7 @@ Partial Public Class frmExtractPupil
             Next
         End Using
 
-        Using oEvent As New Tortenix.DataProxy.Events(CoreV4.Common.ConnectionKey)
+        Using oEvent As New Events(CoreV4.Common.ConnectionKey)
             m_listEventLookup = oEvent.EventLookup(False)
 
             For Each e In m_listEventLookup

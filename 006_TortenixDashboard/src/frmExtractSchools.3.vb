@@ -2,7 +2,7 @@ Imports Tortenix.Model.School
 Imports Tortenix.Models
 Imports Tortenix.DataProxy.Core
 Imports Tortenix.DataObject
-Imports Tortenix.DataProxy.School
+Imports School
 
 
 Partial Public Class frmExtractSchools

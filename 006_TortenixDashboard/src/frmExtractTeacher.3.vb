@@ -441,7 +441,7 @@ Partial Public Class frmExtractTeacher
         Dim ret As New Tortenix.DataObject.dtoExtactResult
         ' The Using block disposes the proxy once the call returns, including when the call
         ' throws.
-        Using svc As New Tortenix.DataProxy.Teacher(Common.ConnectionKey)
+        Using svc As New Teacher(Common.ConnectionKey)
             ret = svc.GetTeacherExtract(dto)
         End Using
         Return ret.CommandText

@@ -8,7 +8,7 @@ Imports Tortenix.DataObject.Models
 ''' </summary>
 Public Class frmFaculty
     Inherits frmRecordCardBase
-    Private tblFaculty As Models.tblFaculty
+    Private tblFaculty As DataObject.Models.tblFaculty
 
 #Region "FormSetUp"
     Protected Overrides Sub SetFunctionKey()
@@ -34,7 +34,7 @@ Public Class frmFaculty
 
         'Initialising a new faculty
         If ID = Guid.Empty Then
-            tblFaculty = New Models.tblFaculty
+            tblFaculty = New DataObject.Models.tblFaculty
 
             Exists = False
             Padlockextender1.SetEnablePadlock(txtFacultyDsc, CoreV4.EnableType.Never)
@@ -57,7 +57,7 @@ Public Class frmFaculty
 
         ' If no record comes back for the ID, the card falls back to a blank new record.
         If tblFaculty Is Nothing Then
-            tblFaculty = New Models.tblFaculty
+            tblFaculty = New DataObject.Models.tblFaculty
             Exists = False
         End If
 

@@ -52,7 +52,7 @@ Public Class frmFunding
                 ' sit on this record first.
                 Me.SyncLookupView(ID)
                 'Get the Funding DTO 
-                Using tblData As New Tortenix.DataProxy.Funding(CoreV4.Common.ConnectionKey)
+                Using tblData As New Funding(CoreV4.Common.ConnectionKey)
                     tblFunding = tblData.GetFunding(ID)
                 End Using
 
@@ -86,7 +86,7 @@ Public Class frmFunding
     End Sub
 
     Public Overrides Function ValidateData() As String
-        Using tblData As New Tortenix.DataProxy.Funding(CoreV4.Common.ConnectionKey)
+        Using tblData As New Funding(CoreV4.Common.ConnectionKey)
             Return tblData.ValidateFunding(tblFunding)
         End Using
     End Function
@@ -112,7 +112,7 @@ Public Class frmFunding
                 LKbm.Position = LKbm.Position - 1
             End If
 
-            Using tblData As New Tortenix.DataProxy.Funding(CoreV4.Common.ConnectionKey)
+            Using tblData As New Funding(CoreV4.Common.ConnectionKey)
                 tblData.UpdateFunding(UpdateContext, tblFunding)
             End Using
 

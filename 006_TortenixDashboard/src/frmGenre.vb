@@ -39,7 +39,7 @@ Public Class frmGenre
                 ' sit on this record first.
                 Me.SyncLookupView(ID)
                 'Get the Genre DTO 
-                Using tblData As New Tortenix.DataProxy.Genre(CoreV4.Common.ConnectionKey)
+                Using tblData As New Genre(CoreV4.Common.ConnectionKey)
                     tblGenre = tblData.GetGenre(ID)
                 End Using
 
@@ -97,7 +97,7 @@ Public Class frmGenre
                 LKbm.Position = LKbm.Position - 1
             End If
 
-            Using tblData As New Tortenix.DataProxy.Genre(CoreV4.Common.ConnectionKey)
+            Using tblData As New Genre(CoreV4.Common.ConnectionKey)
                 tblData.UpdateGenre(UpdateContext, tblGenre)
             End Using
 

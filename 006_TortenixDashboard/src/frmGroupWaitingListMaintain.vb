@@ -204,7 +204,7 @@ Public Class frmGroupWaitingListMaintain
         m_dModified = dModified
 
         'get pupil and payer details
-        Using dbContact As New DataProxy.Contact(Common.ConnectionKey)
+        Using dbContact As New Contact(Common.ConnectionKey)
             m_tblPupilContact = dbContact.GetContact(tblGroupWaitingList.PupilID)
             m_tblDebtorContact = dbContact.GetContact(tblGroupWaitingList.Debtor)
         End Using

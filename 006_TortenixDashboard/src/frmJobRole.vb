@@ -32,7 +32,7 @@ Public Class frmJobRole
         Else
             Try
                 Me.SyncLookupView(ID)
-                Using dal As New DataProxy.JobRole(ConnectionKey)
+                Using dal As New JobRole(ConnectionKey)
                     tblJobRole = dal.GetJobRole(ID)
                 End Using
                 Me.Exists = True
@@ -82,7 +82,7 @@ Public Class frmJobRole
                 Me.LKbm.Position += 1
                 Me.LKbm.Position -= 1
             End If
-            Using dal As New DataProxy.JobRole(ConnectionKey)
+            Using dal As New JobRole(ConnectionKey)
                 dal.UpdateJobRole(UpdateContext, tblJobRole)
             End Using
 

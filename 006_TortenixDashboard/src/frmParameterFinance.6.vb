@@ -3,8 +3,8 @@ Imports Tortenix.DataObject
 Imports Infragistics.Win.UltraWinGrid
 Imports Infragistics.Win.UltraWinTree
 Imports Tortenix.DataProxy
-Imports Tortenix.DataProxy.ParameterEducation
-Imports Tortenix.DataProxy.ParameterFinance
+Imports ParameterEducation
+Imports ParameterFinance
 Imports Tortenix.DataProxy.Account
 Partial Public Class frmParameterFinance
 	Inherits frmSingleBase

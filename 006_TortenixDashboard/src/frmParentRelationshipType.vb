@@ -107,7 +107,7 @@ Public Class frmParentRelationshipType
             If CurDisplayType = formDisplayType.Edit Then
                 ' The lookup is only touched when the model has tracked changes, but the save
                 ' below always runs.
-                If tblRelationshipType.ChangeTracker.State <> Models.ObjectState.Unchanged Then
+                If tblRelationshipType.ChangeTracker.State <> DataObject.Models.ObjectState.Unchanged Then
 
                     If Exists Then
                         'Update the current information in the lookup.

@@ -80,7 +80,7 @@ Public Class frmPreferences
                 Next
             Next
 
-            Using user As New Tortenix.DataProxy.User(Common.ConnectionKey)
+            Using user As New User(Common.ConnectionKey)
 
                 Dim updateContext As New DataObject.UpdateContext(Common.CurrenttblUser.UserID, m_FunctionKey)
 

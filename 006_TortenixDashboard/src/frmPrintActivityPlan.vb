@@ -23,7 +23,7 @@ Public Class frmPrintActivityPlan
 
         Dim curProvisionType As tblProvisionType
 
-        Using oProvisionType As New DataProxy.ProvisionType(CoreV4.Common.ConnectionKey)
+        Using oProvisionType As New ProvisionType(CoreV4.Common.ConnectionKey)
             curProvisionType = oProvisionType.GetProvisionType(cbxProvisionType.Value)
         End Using
 
@@ -122,7 +122,7 @@ Public Class frmPrintActivityPlan
         If cbxProvisionType.IsItemInList() Then
             Dim selProvisionType As tblProvisionType
 
-            Using oProvisionType As New DataProxy.ProvisionType(CoreV4.Common.ConnectionKey)
+            Using oProvisionType As New ProvisionType(CoreV4.Common.ConnectionKey)
                 selProvisionType = oProvisionType.GetProvisionType(cbxProvisionType.Value)
             End Using
 

@@ -50,7 +50,7 @@ Public Class frmPrintEventRegister
 
     Protected Overrides Sub DefineReports()
 
-        Dim pe As Tortenix.DataObject.Models.tblParameterEducation = Tortenix.DataProxy.ParameterEducation.tblParameterEducation(Common.ConnectionKey)
+        Dim pe As Tortenix.DataObject.Models.tblParameterEducation = ParameterEducation.tblParameterEducation(Common.ConnectionKey)
 
         ' -- Validate input
         If chkEvent.Checked AndAlso cbxEvent.Value Is Nothing Then

@@ -11,7 +11,7 @@ Public Class frmPrintPayClaimReport
 
         cbxPayClaimDate.ValueMember = "PayClaimProcessed"
         cbxPayClaimDate.DisplayMember = "PayClaimDateDsc"
-        Using dt As New Tortenix.DataProxy.Teacher(Tortenix.CoreV4.Common.ConnectionKey)
+        Using dt As New Teacher(Tortenix.CoreV4.Common.ConnectionKey)
             cbxPayClaimDate.DataSource = dt.GetTeacherPayClaimProcessedDates
         End Using
         cbxPayClaimDate.DisplayLayout.Bands(0).ColHeadersVisible = False

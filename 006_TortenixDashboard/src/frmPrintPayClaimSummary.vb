@@ -1,4 +1,4 @@
-Imports Tortenix.DataProxy.ParameterPortal
+Imports ParameterPortal
 Imports Tortenix.DataProxy
 Imports Tortenix.CoreV4
 
@@ -16,7 +16,7 @@ Public Class frmPrintPayClaimSummary
 
         cbxPayClaimDate.ValueMember = "PayClaimProcessed"
         cbxPayClaimDate.DisplayMember = "PayClaimDateDsc"
-        Using dt As New Tortenix.DataProxy.Teacher(Tortenix.CoreV4.Common.ConnectionKey)
+        Using dt As New Teacher(Tortenix.CoreV4.Common.ConnectionKey)
             cbxPayClaimDate.DataSource = dt.GetTeacherPayClaimProcessedDates
         End Using
         cbxPayClaimDate.DisplayLayout.Bands(0).ColHeadersVisible = False

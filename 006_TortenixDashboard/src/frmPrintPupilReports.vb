@@ -81,7 +81,7 @@ Public Class frmPrintPupilReports
         Report.RunTimeLocalFields.Add("__ReportBusinessAddressSingleLine", Tortenix.CoreV4.Common.curConfiguration.GetBusinessAddressSingleLine(True))
         Report.RunTimeLocalFields.Add("__ReportPrintDate", Now.Date)
 
-        Report.RunTimeLocalFields.Add("__UseSubjects", ParameterEducation.get_tblParameterEducation(Tortenix.CoreV4.Common.ConnectionKey).UseSubjects)
+        Report.RunTimeLocalFields.Add("__UseSubjects", ParameterEducation.tblParameterEducation(Tortenix.CoreV4.Common.ConnectionKey).UseSubjects)
 
         ' Report fields use 1/0 while the SQL parameters use True/False. Each side keeps its own
         ' form.
@@ -93,14 +93,14 @@ Public Class frmPrintPupilReports
 
         ' The image key is always added, with Nothing when no logo is set, so the report always
         ' finds the entry.
-        If ParameterPortal.get_tblParameterPortal(Tortenix.CoreV4.Common.ConnectionKey).HeaderLogo IsNot Nothing Then
-            Report.RunTimeLocalImages.Add("HeaderLogo", ParameterPortal.get_tblParameterPortal(Tortenix.CoreV4.Common.ConnectionKey).HeaderLogo)
+        If ParameterPortal.tblParameterPortal(Tortenix.CoreV4.Common.ConnectionKey).HeaderLogo IsNot Nothing Then
+            Report.RunTimeLocalImages.Add("HeaderLogo", ParameterPortal.tblParameterPortal(Tortenix.CoreV4.Common.ConnectionKey).HeaderLogo)
         Else
             Report.RunTimeLocalImages.Add("HeaderLogo", Nothing)
         End If
 
-        If ParameterPortal.get_tblParameterPortal(Tortenix.CoreV4.Common.ConnectionKey).FooterLogo IsNot Nothing Then
-            Report.RunTimeLocalImages.Add("FooterLogo", ParameterPortal.get_tblParameterPortal(Tortenix.CoreV4.Common.ConnectionKey).FooterLogo)
+        If ParameterPortal.tblParameterPortal(Tortenix.CoreV4.Common.ConnectionKey).FooterLogo IsNot Nothing Then
+            Report.RunTimeLocalImages.Add("FooterLogo", ParameterPortal.tblParameterPortal(Tortenix.CoreV4.Common.ConnectionKey).FooterLogo)
         Else
             Report.RunTimeLocalImages.Add("FooterLogo", Nothing)
         End If

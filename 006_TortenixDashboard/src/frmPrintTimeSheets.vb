@@ -5,7 +5,7 @@ Imports Tortenix.DataObject.Models
 Imports Tortenix.DataProxy
 Imports Tortenix.Dashboard.ComboLookup
 Imports Tortenix.Dashboard.TeacherPay
-Imports Tortenix.DataProxy.ParameterEducation
+Imports ParameterEducation
 Imports Tortenix.CoreV4.CoreFunctions
 Imports System.Reflection
 
@@ -56,7 +56,7 @@ Public Class frmPrintTimeSheets
         Reports.Clear()
         Dim objReport As Report
 
-        Dim tParameterEducation As tblParameterEducation = ParameterEducation.get_tblParameterEducation(Tortenix.CoreV4.Common.ConnectionKey)
+        Dim tParameterEducation As tblParameterEducation = ParameterEducation.tblParameterEducation(Tortenix.CoreV4.Common.ConnectionKey)
 
         If Me.rdoCalendar.Checked = True Then
 

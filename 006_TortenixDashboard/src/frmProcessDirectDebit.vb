@@ -26,7 +26,7 @@ Public Class frmProcessDirectDebit
 
         ' With no BankID set, tblBank stays Nothing.
         If Me.tblParameterFinance.BankID IsNot Nothing Then
-            Using objBank As DataProxy.Bank = New DataProxy.Bank(Common.ConnectionKey)
+            Using objBank As Bank = New Bank(Common.ConnectionKey)
                 Me.tblBank = objBank.GetBank(Me.tblParameterFinance.BankID.Value)
             End Using
         End If
@@ -57,7 +57,7 @@ Public Class frmProcessDirectDebit
 
         ' FIND ALL DIRECT DEBITS TO POST
         Dim DDJournal As DataObject.Models.tblJournal
-        Using objPubLed As New DataProxy.Ledger(Common.ConnectionKey)
+        Using objPubLed As New Ledger(Common.ConnectionKey)
             DDJournal = objPubLed.ProcessDirectDebits(Me.Postdate, Common.CurrentCustomer.CustomerNo, Me.tblParameterFinance, Me.UpdateContext)
             If DDJournal IsNot Nothing Then
                 ' A Nothing journal ends the run with no message at all, and an empty journal
@@ -90,7 +90,7 @@ Public Class frmProcessDirectDebit
                     Try
                         Dim Dtable As DataTable = New DataTable()
 
-                        Using objDebtor As New DataProxy.Debtor(Common.ConnectionKey)
+                        Using objDebtor As New Debtor(Common.ConnectionKey)
                             Dtable = objDebtor.ExportDirectDebitFile(DDJournal, Postdate, New dSetStatusText(AddressOf setStatusText), New dsetProgressValue(AddressOf setProgressValue), New dsetProgressMaximum(AddressOf setProgressMaximum))
                         End Using
 

@@ -32,7 +32,7 @@ Public Class frmProductGroup
         Else
             Try
                 Me.SyncLookupView(ID)
-                Using dal As New DataProxy.Product(ConnectionKey)
+                Using dal As New Product(ConnectionKey)
                     tblProductGroup = dal.GetProductGroup(ID)
                 End Using
                 Me.Exists = True
@@ -83,7 +83,7 @@ Public Class frmProductGroup
                 Me.LKbm.Position += 1
                 Me.LKbm.Position -= 1
             End If
-            Using dal As New DataProxy.Product(ConnectionKey)
+            Using dal As New Product(ConnectionKey)
                 dal.UpdateProductGroup(UpdateContext, tblProductGroup)
             End Using
 

@@ -6,17 +6,17 @@ Imports Infragistics.Win
 Public Class frmProvisionType
   Inherits frmRecordCardBase
 #Region "Declarations"
-  Private tblProvisionType As Models.tblProvisionType
+  Private tblProvisionType As DataObject.Models.tblProvisionType
   Private m_AcademicYearStart As Date
   Private m_AcademicYearEnd As Date
 
   Private m_FirstDateChanged As Date
   Private m_LastDateChanged As Date
   Private m_RediariseRequired As Boolean = False
-  Private m_tblCalendarExcludeDates As List(Of Models.tblCalendarExcludeDate)
+  Private m_tblCalendarExcludeDates As List(Of DataObject.Models.tblCalendarExcludeDate)
   Private m_DefineProvisionBreaks As Boolean
   Private m_ComplexType As Boolean = True       'Default to complex provision type 
-  Private m_listAdhocProvisionPeriods As List(Of Models.tblProvisionPeriod)
+  Private m_listAdhocProvisionPeriods As List(Of DataObject.Models.tblProvisionPeriod)
   Private currentAcademicYear As Integer = Nothing
 
 
@@ -80,12 +80,12 @@ Public Class frmProvisionType
     Me.txtProvisionTypeDsc.Focus()
 
     Me.CurDisplayType = DisplayType
-    Me.m_tblCalendarExcludeDates = New List(Of Models.tblCalendarExcludeDate)
+    Me.m_tblCalendarExcludeDates = New List(Of DataObject.Models.tblCalendarExcludeDate)
 
     ' An empty ID means a new record. Non-complex mode hides the period type choice and pre-fills
     ' the description.
     If ID = Nothing Then
-      tblProvisionType = New Models.tblProvisionType
+      tblProvisionType = New DataObject.Models.tblProvisionType
       Me.Exists = False
 
       If Me.m_ComplexType = True Then
@@ -118,7 +118,7 @@ Public Class frmProvisionType
 
     ' Covers a lookup that returned no record for the ID, which is then treated as a new record.
     If tblProvisionType Is Nothing Then
-      tblProvisionType = New Models.tblProvisionType
+      tblProvisionType = New DataObject.Models.tblProvisionType
       Me.Exists = False
     End If
 
@@ -166,7 +166,7 @@ Public Class frmProvisionType
       setProgressText("Process Complete.")
 
       If Me.CurDisplayType = CoreV4.formDisplayType.Copy Then
-        If tblProvisionType.ChangeTracker.State <> Models.ObjectState.Deleted Then
+        If tblProvisionType.ChangeTracker.State <> DataObject.Models.ObjectState.Deleted Then
           Dim activeRecord As DataObject.dtoProvisionTypeLookup
           If Me.Exists = True Then
             activeRecord = CType(Me.LKbm.Current, DataObject.dtoProvisionTypeLookup)
@@ -194,7 +194,7 @@ Public Class frmProvisionType
         ' Annual and ad hoc types get their periods generated only when first added. The
         ' empty-period check below then applies to every period type.
         If (tblProvisionType.PeriodType = "A") OrElse (tblProvisionType.PeriodType = "U") Then
-          If tblProvisionType.ChangeTracker.State = Models.ObjectState.Added Then
+          If tblProvisionType.ChangeTracker.State = DataObject.Models.ObjectState.Added Then
             BO.GetNewAnnualProvisionPeriods(tblProvisionType)
           End If
         End If
@@ -282,8 +282,8 @@ Public Class frmProvisionType
       Case "ProvisionType_RemoveTerm"
         ' With no active row this does nothing, but it still reports the click as handled.
         If Not (dgProvisionPeriods.ActiveRow Is Nothing) Then
-          Dim activeRecord As Models.tblProvisionPeriod
-          activeRecord = CType(Me.dgProvisionPeriods.ActiveRow.ListObject, Models.tblProvisionPeriod)
+          Dim activeRecord As DataObject.Models.tblProvisionPeriod
+          activeRecord = CType(Me.dgProvisionPeriods.ActiveRow.ListObject, DataObject.Models.tblProvisionPeriod)
           ' Marked rather than removed, so the change tracker deletes the row on save. The grid
           ' itself disallows deletion.
           activeRecord.MarkAsDeleted
@@ -303,7 +303,7 @@ Public Class frmProvisionType
         End If
         If m_DefineProvisionBreaks = True Then
           'Set half terms for all records
-          For Each existingHalfTerm As Models.tblProvisionPeriod In tblProvisionType.tblProvisionPeriods
+          For Each existingHalfTerm As DataObject.Models.tblProvisionPeriod In tblProvisionType.tblProvisionPeriods
             ' Worked example: a period of 70 days gives (70 - 7) \ 2 = 31, so the break runs from
             ' FromDate + 31 to ToDate - 31, which is 8 days in the middle of the term. Periods
             ' shorter than 7 days get an offset of 0, so the break covers the whole period.
@@ -318,7 +318,7 @@ Public Class frmProvisionType
           Next
         Else
           'Clear half terms for all records
-          For Each existingHalfTerm As Models.tblProvisionPeriod In tblProvisionType.tblProvisionPeriods
+          For Each existingHalfTerm As DataObject.Models.tblProvisionPeriod In tblProvisionType.tblProvisionPeriods
             existingHalfTerm.BreakFromDate = Nothing
             existingHalfTerm.BreakToDate = Nothing
           Next
@@ -449,8 +449,8 @@ Public Class frmProvisionType
         Case "FromDate", "FromDate", "ToDate", "BreakFromDate", "BreakToDate"
           ' Newly added provision types are not checked against billing periods and do not record
           ' changed dates.
-          If Not (Me.tblProvisionType.ChangeTracker.State = Models.ObjectState.Added) Then
-            Dim existingProvisionPeriod As Models.tblProvisionPeriod = CType(e.Cell.Row.ListObject, Models.tblProvisionPeriod)
+          If Not (Me.tblProvisionType.ChangeTracker.State = DataObject.Models.ObjectState.Added) Then
+            Dim existingProvisionPeriod As DataObject.Models.tblProvisionPeriod = CType(e.Cell.Row.ListObject, DataObject.Models.tblProvisionPeriod)
 
             Dim DB As New SQLManager(Common.ConnectionKey)
 

@@ -116,8 +116,8 @@ Partial Public Class frmPupilActivityPlan
         For Each row As UltraGridRow In dgProvision.Rows
             ' ListObject is the bound provision, so the changes below are made to that object
             ' itself.
-            Dim thisProvision As Models.tblProvision = row.ListObject
-            Dim tblSchedule As Models.tblSchedule
+            Dim thisProvision As DataObject.Models.tblProvision = row.ListObject
+            Dim tblSchedule As DataObject.Models.tblSchedule
             'Set provision dependant values
             thisProvision.tblActivityPlan.CurrentDuration = row.Cells("SessionDuration").Value
             'Free form venue
@@ -153,7 +153,7 @@ Partial Public Class frmPupilActivityPlan
 
             m_tblActivityPlan.AutoDiarise = Me.chkAutoDiarise.Checked
 
-            tblSchedule = New Models.tblSchedule
+            tblSchedule = New DataObject.Models.tblSchedule
             tblSchedule.Provision = thisProvision.Provision
             tblSchedule.NoOfSessions = row.Cells("NoOfSessions").Value
             tblSchedule.Duration = row.Cells("SessionDuration").Value
@@ -227,14 +227,14 @@ Partial Public Class frmPupilActivityPlan
 
 
         'Set the Provision Level Values
-        Dim newPupilTuition As Models.tblPupilTuition
-        Dim pupilDetail As Models.tblPupilTuitionDetail
+        Dim newPupilTuition As DataObject.Models.tblPupilTuition
+        Dim pupilDetail As DataObject.Models.tblPupilTuitionDetail
         Dim BillingPeriod As PupilTuition.TuitionBilling
         Dim RowOffset As Integer
-        Dim selectedActivityRate As Models.tblActivityRate
+        Dim selectedActivityRate As DataObject.Models.tblActivityRate
         Dim tuitionInfo As PupilTuition.TuitionInfo
 
-        newPupilTuition = New Models.tblPupilTuition
+        newPupilTuition = New DataObject.Models.tblPupilTuition
         With newPupilTuition
             .PupilID = m_PupilId
             .ActivityRate = Me.cbxActivityRate.Value
@@ -250,7 +250,7 @@ Partial Public Class frmPupilActivityPlan
             .CoachRouteStop = Me.TortenixCoachRoute1.CoachRouteStop
         End With
 
-        pupilDetail = New Models.tblPupilTuitionDetail
+        pupilDetail = New DataObject.Models.tblPupilTuitionDetail
         With pupilDetail
             .StartDate = Me.dtpStartDate.Value
             .ActivityPlan = m_tblActivityPlan.ActivityPlan

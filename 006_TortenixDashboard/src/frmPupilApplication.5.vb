@@ -224,7 +224,7 @@ Partial Public Class frmPupilApplication
                 ' is never picked.
                 Dim EffectiveDate As Date = CDate("01-01-1970")
                 Using ar As New ActivityRate(Common.ConnectionKey)
-                    For Each arc As Models.tblActivityRateCharge In ar.GetActivityRate(CType(cbxActivityRate.Value, Guid)).tblActivityRateCharges
+                    For Each arc As DataObject.Models.tblActivityRateCharge In ar.GetActivityRate(CType(cbxActivityRate.Value, Guid)).tblActivityRateCharges
                         ' Keeps the charge with the latest effective date on or before the start
                         ' date. Band1Charge is scaled by minutes over 60, so 30 at 45 minutes
                         ' gives 22.50. If no charge qualifies, the total stays 0.
@@ -261,7 +261,7 @@ Partial Public Class frmPupilApplication
     ''' describes a new plan's provisions and switches between the instrument and course layouts.
     ''' </summary>
     Private Sub ActivityPlan_Refresh()
-        Dim tblActivity As Models.tblActivity
+        Dim tblActivity As DataObject.Models.tblActivity
 
         ' Only an existing plan takes its id from the combo. A new plan keeps the id set when it
         ' was created.
@@ -277,7 +277,7 @@ Partial Public Class frmPupilApplication
             ' Both operands are evaluated here. A plan from the store replaces the held one; when
             ' the store has none, the held plan is used instead.
             If Schedule.GetActivityPlan(m_ActivityPlanID) IsNot Nothing Or m_tblActivityPlan IsNot Nothing Then
-                Dim tblActivityPlan As Models.tblActivityPlan = Schedule.GetActivityPlan(m_ActivityPlanID)
+                Dim tblActivityPlan As DataObject.Models.tblActivityPlan = Schedule.GetActivityPlan(m_ActivityPlanID)
                 If tblActivityPlan Is Nothing Then
                     tblActivityPlan = m_tblActivityPlan
                 Else
@@ -292,15 +292,15 @@ Partial Public Class frmPupilApplication
                     ' then day, time and teacher.
                     Dim tblProvisionDsc As Text.StringBuilder = New Text.StringBuilder()
                     tblProvisionDsc.Append(String.Format("{0}{1} {0}", vbNewLine, cbxCustomer.Text))
-                    For Each tblProvision As Models.tblProvision In tblActivityPlan.tblProvisions
+                    For Each tblProvision As DataObject.Models.tblProvision In tblActivityPlan.tblProvisions
                         tblProvisionDsc.Append(String.Format("{0} : ", tblProvision.ProvisionDsc))
-                        For Each tbls As Models.tblSchedule In tblProvision.tblSchedules
+                        For Each tbls As DataObject.Models.tblSchedule In tblProvision.tblSchedules
                             tblProvisionDsc.Append(String.Format("{0} x {1} mins ", tbls.NoOfSessions, tbls.Duration))
                         Next
-                        For Each tbls As Models.tblSchedule In tblProvision.tblSchedules
+                        For Each tbls As DataObject.Models.tblSchedule In tblProvision.tblSchedules
                             ' Day, time and teacher are appended once per contract line detail. A
                             ' schedule without details shows only its session counts.
-                            For Each tblcld As Models.tblTeacherContractLineDetail In tbls.tblTeacherContractLineDetails
+                            For Each tblcld As DataObject.Models.tblTeacherContractLineDetail In tbls.tblTeacherContractLineDetails
                                 ' Day 7 shows no day. DayNames starts at Sunday, so 6 maps to
                                 ' index 0 and every other value shifts up by one: 0 gives index 1,
                                 ' which is Monday.
@@ -341,7 +341,7 @@ Partial Public Class frmPupilApplication
                 cbxSubject.Value = tblActivity.DefaultSubject
             End If
 
-            Dim tblActivityGroup As Models.tblActivityGroup
+            Dim tblActivityGroup As DataObject.Models.tblActivityGroup
             Using ActivityGroup As New ActivityGroup(Common.ConnectionKey)
                 tblActivityGroup = ActivityGroup.GetActivityGroup(tblActivity.ActivityGroup)
             End Using
@@ -375,12 +375,12 @@ Partial Public Class frmPupilApplication
     ''' <summary>
     ''' Adopts a plan returned from the plan dialog and refreshes the layout from it.
     ''' </summary>
-    Private Sub ActivityPlanCreated(ActivityPlan As Models.tblActivityPlan) Handles frmActivityPlan.ActivityPlanAdded
+    Private Sub ActivityPlanCreated(ActivityPlan As DataObject.Models.tblActivityPlan) Handles frmActivityPlan.ActivityPlanAdded
         Me.m_tblActivityPlan = ActivityPlan
         Me.m_ActivityPlanID = Me.m_tblActivityPlan.ActivityPlan
 
         If m_tblActivityPlan IsNot Nothing Then
-            Dim tblProvision As Models.tblProvision = Me.m_tblActivityPlan.tblProvisions(0)
+            Dim tblProvision As DataObject.Models.tblProvision = Me.m_tblActivityPlan.tblProvisions(0)
             ' A start date outside the first provision's date range is moved to that provision's
             ' start.
             If CDate(dtStartDate.Value.Date) < tblProvision.StartDate OrElse
@@ -427,7 +427,7 @@ Partial Public Class frmPupilApplication
             CType(IIf(m_tblPupilApplication.CustomerType = "S",
                 Schedule.ActivityType.SchoolActivity,
                 Schedule.ActivityType.CentreActivity), Schedule.ActivityType),
-            New List(Of Models.tblActivityPlan),
+            New List(Of DataObject.Models.tblActivityPlan),
             CType(m_tblPupilApplication.CustomerType, String),
             CType(cbxCustomer.Value, Guid),
             CType(cbxCustomer.SelectedRow.Cells("Name").Value, String),

@@ -8,18 +8,18 @@ Public Class frmPupilCourse
     Inherits frmInputBase
 
     Private Property Tuition
-    Private m_tblPupilTuition As Models.tblPupilTuition
-    Private m_tblProvision As Models.tblProvision
-    Private m_tblPupilTuitionDetail As Models.tblPupilTuitionDetail
-    Private m_tblPupilProvision As Models.tblPupilProvision
-    Private m_tblPupilBillingPeriod As Models.tblPupilBillingPeriod
-    Private m_tblActivityPlan As Models.tblActivityPlan
+    Private m_tblPupilTuition As DataObject.Models.tblPupilTuition
+    Private m_tblProvision As DataObject.Models.tblProvision
+    Private m_tblPupilTuitionDetail As DataObject.Models.tblPupilTuitionDetail
+    Private m_tblPupilProvision As DataObject.Models.tblPupilProvision
+    Private m_tblPupilBillingPeriod As DataObject.Models.tblPupilBillingPeriod
+    Private m_tblActivityPlan As DataObject.Models.tblActivityPlan
 
-    Private m_tblPupilTuitionList As List(Of Models.tblPupilTuition)
-    Private m_tblDiaryVenueList As List(Of Models.tblDiaryVenue)
-    Private m_tblActivityGroup As Models.tblActivityGroup
+    Private m_tblPupilTuitionList As List(Of DataObject.Models.tblPupilTuition)
+    Private m_tblDiaryVenueList As List(Of DataObject.Models.tblDiaryVenue)
+    Private m_tblActivityGroup As DataObject.Models.tblActivityGroup
 
-    Protected Friend Event RowModified(ByVal drTuition As Models.tblPupilTuition, ByVal tblActivityPlan As Models.tblActivityPlan)
+    Protected Friend Event RowModified(ByVal drTuition As DataObject.Models.tblPupilTuition, ByVal tblActivityPlan As DataObject.Models.tblActivityPlan)
 
     Private m_SourceType As sourceType
     ''' <summary>
@@ -53,7 +53,7 @@ Public Class frmPupilCourse
     Private m_PupilId As Guid
     Private m_PupilFirstName As String
     Private m_PupilLastName As String
-    Private m_tblPupil As Models.tblPupil
+    Private m_tblPupil As DataObject.Models.tblPupil
     Private m_Debtor As Guid
     Private m_PayerName As String
 
@@ -135,11 +135,11 @@ Public Class frmPupilCourse
             Dim CurrentMonth As Byte
             Dim CurrentYear As Int16
             Dim AcademicDate As Date
-            Dim tblProvisionType As Models.tblProvisionType
-            Dim tblProvisionPeriod As Models.tblProvisionPeriod
-            Dim tblProvisionPeriods As List(Of Models.tblProvisionPeriod)
+            Dim tblProvisionType As DataObject.Models.tblProvisionType
+            Dim tblProvisionPeriod As DataObject.Models.tblProvisionPeriod
+            Dim tblProvisionPeriods As List(Of DataObject.Models.tblProvisionPeriod)
             Dim provisionType As Guid
-            Dim tblBilling As Models.tblBillingType
+            Dim tblBilling As DataObject.Models.tblBillingType
 
             If m_tblActivityPlan Is Nothing Then
                 CurrentMonth = ParameterEducation.tblParameterEducation(CoreV4.Common.ConnectionKey).StartAcademicYearMonth
@@ -171,14 +171,14 @@ Public Class frmPupilCourse
     ''' Defaults are set and Modified is cleared before addhandlers runs, so setting them up does
     ''' not mark the form as changed.
     ''' </summary>
-    Public Sub Display(ByVal SourceType As sourceType, ByVal tblDiaryVenueList As List(Of Models.tblDiaryVenue), Optional ByVal tblPupil As Models.tblPupil = Nothing)
+    Public Sub Display(ByVal SourceType As sourceType, ByVal tblDiaryVenueList As List(Of DataObject.Models.tblDiaryVenue), Optional ByVal tblPupil As DataObject.Models.tblPupil = Nothing)
 
         m_tblDiaryVenueList = tblDiaryVenueList
 
         m_SourceType = SourceType
-        m_tblPupilTuitionList = New List(Of Models.tblPupilTuition)
-        m_tblPupilTuition = New Models.tblPupilTuition
-        m_tblPupilTuitionDetail = New Models.tblPupilTuitionDetail
+        m_tblPupilTuitionList = New List(Of DataObject.Models.tblPupilTuition)
+        m_tblPupilTuition = New DataObject.Models.tblPupilTuition
+        m_tblPupilTuitionDetail = New DataObject.Models.tblPupilTuitionDetail
         m_tblPupilTuition.tblPupilTuitionDetails.Add(m_tblPupilTuitionDetail)
         chkTime.Checked = True
         cbxGroup.Value = "A"
@@ -237,8 +237,8 @@ Public Class frmPupilCourse
             txtPrevYearsInTuition.Value = 0
             txtStartGrade.Text = ""
 
-            m_tblPupilTuition = New Models.tblPupilTuition
-            m_tblPupilTuitionDetail = New Models.tblPupilTuitionDetail
+            m_tblPupilTuition = New DataObject.Models.tblPupilTuition
+            m_tblPupilTuitionDetail = New DataObject.Models.tblPupilTuitionDetail
             m_tblPupilTuition.tblPupilTuitionDetails.Add(m_tblPupilTuitionDetail)
 
             cbxGroup.Value = "A"
@@ -328,7 +328,7 @@ Public Class frmPupilCourse
 
         'check pupil isn't already in lesson
         If Not ParameterEducation.tblParameterEducation(CoreV4.Common.ConnectionKey).AllowDuplicatePupilTuition Then
-            For Each pt As Models.tblPupilTuitionDetail In
+            For Each pt As DataObject.Models.tblPupilTuitionDetail In
                 (From tblPupilTuitionDetails In m_tblPupilTuition.tblPupilTuitionDetails
                  Where tblPupilTuitionDetails.ActivityPlan = m_tblActivityPlan.ActivityPlan)
 
@@ -372,7 +372,7 @@ Public Class frmPupilCourse
             If gbxCourse.Visible Then
             End If
         End With
-        Dim provisionType As Models.tblProvisionType
+        Dim provisionType As DataObject.Models.tblProvisionType
         Using tblProvisionType As New Education.ProvisionType(CoreV4.Common.ConnectionKey)
             provisionType = tblProvisionType.GetProvisionType(m_tblActivityPlan.ProvisionType)
         End Using
@@ -432,7 +432,7 @@ Public Class frmPupilCourse
                                                     .Duration = txtDuration.Value, .Offset = pupilOffset}
         tuitionInfo.Subject = cbxSubject.Value
 
-        Dim tblActivityPlan As New List(Of Models.tblActivityPlan)
+        Dim tblActivityPlan As New List(Of DataObject.Models.tblActivityPlan)
         tblActivityPlan.Add(m_tblActivityPlan)
         ' Provisions are checked first, then attendance, then the billing period.
         Using pt As New PupilTuition(CoreV4.Common.ConnectionKey)
@@ -575,11 +575,11 @@ Public Class frmPupilCourse
     ''' module. An empty result shows the "no activity plans" label.
     ''' </summary>
     Public Sub RefreshActivityPlans()
-        Dim tblCourses As List(Of Models.tblActivityPlan)
+        Dim tblCourses As List(Of DataObject.Models.tblActivityPlan)
         Using crs As New Course(CoreV4.Common.ConnectionKey)
             tblCourses = crs.GetCoursesByVenue(cbxCentre.Value, cbxAcedemicYear.Value, dtpStartDate.Value)
         End Using
-        Dim tblPlans = New List(Of Models.tblActivityPlan)
+        Dim tblPlans = New List(Of DataObject.Models.tblActivityPlan)
         For Each p In tblCourses
             ' The Guid? cast makes this a nullable comparison. With no module selected the result
             ' is Nothing, which the If treats as False, so no plans are listed.
@@ -681,10 +681,10 @@ Public Class frmPupilCourse
     End Sub
 
     Private Sub dgActivityPlan_AfterRowActivate(sender As Object, e As EventArgs) Handles dgActivityPlan.AfterRowActivate
-        Dim tblActivity As Models.tblActivity
+        Dim tblActivity As DataObject.Models.tblActivity
         Dim activityDate As Date
 
-        m_tblActivityPlan = DirectCast(dgActivityPlan.ActiveRow.ListObject, Models.tblActivityPlan)
+        m_tblActivityPlan = DirectCast(dgActivityPlan.ActiveRow.ListObject, DataObject.Models.tblActivityPlan)
         Using Activity As New Education.Activity(CoreV4.Common.ConnectionKey)
             tblActivity = Activity.GetActivity(m_tblActivityPlan.Activity)
         End Using
@@ -697,7 +697,7 @@ Public Class frmPupilCourse
         activityDate = Me.dtpStartDate.Value
         ' The bounds are inclusive, and if provisions overlap the last match wins. If none
         ' contains the start date, m_tblProvision keeps whatever it held before.
-        For Each p As Models.tblProvision In m_tblActivityPlan.tblProvisions
+        For Each p As DataObject.Models.tblProvision In m_tblActivityPlan.tblProvisions
             If activityDate >= p.StartDate AndAlso activityDate <= p.EndDate Then
                 m_tblProvision = p
             End If

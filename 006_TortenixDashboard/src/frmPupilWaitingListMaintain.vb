@@ -180,7 +180,7 @@ Public Class frmPupilWaitingListMaintain
                 ' from it.
                 If .TeacherID IsNot Nothing Then
 
-                    Using t As New DataProxy.Teacher(CoreV4.Common.ConnectionKey)
+                    Using t As New Teacher(CoreV4.Common.ConnectionKey)
                         .TeacherName = t.GetTeacherName(.TeacherID.Value)
                     End Using
                 End If

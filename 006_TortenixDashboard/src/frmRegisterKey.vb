@@ -7,7 +7,7 @@ Imports Tortenix.DataObject.Models
 Public Class frmRegisterKey
     Inherits Dashboard.frmRecordCardBase
 
-    Dim tblRegisterKey As Models.tblRegisterKey
+    Dim tblRegisterKey As DataObject.Models.tblRegisterKey
 
 #Region " Dialogue Built / Destroy "
     Protected Overrides Sub SetFunctionKey()

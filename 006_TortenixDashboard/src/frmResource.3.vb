@@ -85,7 +85,7 @@ Partial Public Class frmResource
                         ' The proxy is handed the resource itself. The grid reads repairs through
                         ' bsResourceRepair, which DisplayData binds to
                         ' tblResource.tblResourceRepairs.
-                        Using oResourceRepair As New Tortenix.DataProxy.ResourceRepairs(Common.ConnectionKey)
+                        Using oResourceRepair As New ResourceRepairs(Common.ConnectionKey)
                             oResourceRepair.GetResourceRepairs(Me.tblResource)
                         End Using
                         Me.m_resourceRepairsLoaded = True
@@ -293,7 +293,7 @@ Partial Public Class frmResource
         ' Since there will be no repairs when adding it before we assign this 
         ' lookup with the default value before binding the data grid, otherwise
         ' it will throw an error as it cannot locate the item in the list.
-        Using oResourceRepairer As New Tortenix.DataProxy.ResourceRepairs(Common.ConnectionKey)
+        Using oResourceRepairer As New ResourceRepairs(Common.ConnectionKey)
             ' This runs only when the combo has rows, and it assumes the fresh lookup also returns
             ' at least one item.
             If cbxRepairer.Rows.Count > 0 Then cbxRepairer.Value = oResourceRepairer.RepairerLookup(False).Item(0).ID

@@ -106,7 +106,7 @@ Partial Public Class frmResourceHireLoan
 
                     'Only populate the payer if this is a new hire
                     Dim tblContact As New tblContact
-                    Using dataLookup As New DataProxy.Contact(Common.ConnectionKey)
+                    Using dataLookup As New Contact(Common.ConnectionKey)
                         tblContact = dataLookup.GetContact(m_ContactID)
                     End Using
 

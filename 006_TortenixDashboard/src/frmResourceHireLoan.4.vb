@@ -114,7 +114,7 @@ Partial Public Class frmResourceHireLoan
                                         If objRequirement.ResourceType Is Nothing Then
                                             strText.AppendLine("Unspecified")
                                         Else
-                                            Using objResource As New DataProxy.ResourceType(ConnectionKey)
+                                            Using objResource As New ResourceType(ConnectionKey)
                                                 strText.AppendLine(objResource.GetResourceType(objRequirement.ResourceType).ResourceTypeDsc)
                                             End Using
                                         End If

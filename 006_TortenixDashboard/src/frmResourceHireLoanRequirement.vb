@@ -92,7 +92,7 @@ Public Class frmResourceHireLoanRequirement
 
         m_DashboardView = LKView
 
-        Using dal As New DataProxy.ResourceHireLoan(Common.ConnectionKey)
+        Using dal As New ResourceHireLoan(Common.ConnectionKey)
             m_tblResourceHireLoan = dal.GetResourceHireLoan(tblResourceHireLoan.HireID)
         End Using
 
@@ -275,7 +275,7 @@ Public Class frmResourceHireLoanRequirement
         If m_tblResourceHireLoan.IsHire Then
             Dim tblBillingType As New tblBillingType
 
-            Using dal As New DataProxy.BillingType(Common.ConnectionKey)
+            Using dal As New BillingType(Common.ConnectionKey)
                 tblBillingType = dal.GetBillingType(m_tblResourceHireLoan.BillingType)
             End Using
 
@@ -293,7 +293,7 @@ Public Class frmResourceHireLoanRequirement
 
         ' Update database
 
-        Using dal As New DataProxy.ResourceHireLoan(Common.ConnectionKey)
+        Using dal As New ResourceHireLoan(Common.ConnectionKey)
             dal.UpdateResourceHireLoan(UpdateContext, m_tblResourceHireLoan)
         End Using
 

@@ -45,7 +45,7 @@ Public Class frmResourceLocation
                 SyncLookupView(ID)
 
                 'get the resource location
-                Using da As New Tortenix.DataProxy.ResourceLocation(ConnectionKey)
+                Using da As New ResourceLocation(ConnectionKey)
                     tblResourceLocation = da.GetResourceLocation(ID)
                 End Using
 
@@ -85,7 +85,7 @@ Public Class frmResourceLocation
     Public Overrides Function ValidateData() As String
 
         'create the data layer
-        Using Da As New Tortenix.DataProxy.ResourceLocation(ConnectionKey)
+        Using Da As New ResourceLocation(ConnectionKey)
             'validate the record
             Return Da.ValidateResourceLocation(tblResourceLocation)
 
@@ -119,7 +119,7 @@ Public Class frmResourceLocation
             End If
 
             'save the data
-            Using da As New Tortenix.DataProxy.ResourceLocation(ConnectionKey)
+            Using da As New ResourceLocation(ConnectionKey)
                 da.UpdateResourceLocation(UpdateContext, tblResourceLocation)
             End Using
 

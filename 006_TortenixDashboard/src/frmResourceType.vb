@@ -120,7 +120,7 @@ Public Class frmResourceType
 
             If CurDisplayType = formDisplayType.Edit Then
                 'Update Look Up List To Reflect changes
-                If tblResourceType.ChangeTracker.State = Models.ObjectState.Deleted Then
+                If tblResourceType.ChangeTracker.State = DataObject.Models.ObjectState.Deleted Then
 
                 Else
                     Dim r As DataObject.dtoResourceTypeLookup
@@ -186,7 +186,7 @@ Public Class frmResourceType
         'Populate the grid with all resources of the current type, as long as the resource type
         'has been saved
 
-        If tblResourceType.ChangeTracker.State <> Models.ObjectState.Added Then
+        If tblResourceType.ChangeTracker.State <> DataObject.Models.ObjectState.Added Then
 
             Using dao As New DataObject.Resource(ConnectionKey)
                 rs = New ComponentModel.BindingList(Of dtoResourceLookup)(dao.ResourceLookup(False, "ResourceType", tblResourceType.ResourceType))

@@ -91,7 +91,7 @@ Public Class frmSponsor
             If CurDisplayType = CoreV4.formDisplayType.dataDisplay Then
                 ' Deleted records are still passed to UpdateSponsor, but they are not written back
                 ' into the lookup.
-                If tblSponsor.ChangeTracker.State <> Models.ObjectState.Deleted Then
+                If tblSponsor.ChangeTracker.State <> DataObject.Models.ObjectState.Deleted Then
 
 
                     Dim SponsorLookupRow As dtoSponsorLookup

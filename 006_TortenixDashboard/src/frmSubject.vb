@@ -4,7 +4,7 @@ Imports Tortenix.CoreV4
 Public Class frmSubject
     Inherits frmRecordCardBase
 
-    Private tblSubject As Models.tblSubject
+    Private tblSubject As DataObject.Models.tblSubject
 
     Protected Overrides Sub SetFunctionKey()
         m_FunctionKey = "Subject"
@@ -40,7 +40,7 @@ Public Class frmSubject
 
         ' if the id is empty then this is a new object.
         If ID = Guid.Empty Then
-            tblSubject = New Models.tblSubject
+            tblSubject = New DataObject.Models.tblSubject
             Exists = False
             PadlockExtender1.SetEnablePadlock(txtSubjectDsc, EnableType.Insert)
 
@@ -49,7 +49,7 @@ Public Class frmSubject
             Try
                 SyncLookupView(ID)
 
-                Using objSubject As New DataProxy.Subject(Common.ConnectionKey)
+                Using objSubject As New Subject(Common.ConnectionKey)
                     tblSubject = objSubject.GetSubject(ID)
                 End Using
                 Exists = True
@@ -65,7 +65,7 @@ Public Class frmSubject
 
         ' A lookup that finds no row falls back to a blank new subject rather than failing.
         If tblSubject Is Nothing Then
-            tblSubject = New Models.tblSubject
+            tblSubject = New DataObject.Models.tblSubject
             Exists = False
         End If
 
@@ -95,7 +95,7 @@ Public Class frmSubject
 
     Public Overrides Function ValidateData() As String
 
-        Using SubjectBO As New DataProxy.Subject(Common.ConnectionKey)
+        Using SubjectBO As New Subject(Common.ConnectionKey)
             Return SubjectBO.ValidateSubject(tblSubject)
         End Using
 
@@ -108,7 +108,7 @@ Public Class frmSubject
             ' The lookup list is only kept in step in Edit mode, and only when the entity actually
             ' changed.
             If CurDisplayType = formDisplayType.Edit Then
-                If Not tblSubject.ChangeTracker.State = Models.ObjectState.Unchanged Then
+                If Not tblSubject.ChangeTracker.State = DataObject.Models.ObjectState.Unchanged Then
 
                     Dim lkSubject As dtoSubjectLookup
 
@@ -131,7 +131,7 @@ Public Class frmSubject
                 End If
             End If
 
-            Using objSubject As New DataProxy.Subject(Common.ConnectionKey)
+            Using objSubject As New Subject(Common.ConnectionKey)
                 objSubject.UpdateSubject(UpdateContext, tblSubject)
             End Using
 

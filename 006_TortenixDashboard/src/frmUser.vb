@@ -152,7 +152,7 @@ Partial Public Class frmUser
         Try
             ' Validation is skipped when the record is marked deleted, so a delete goes through
             ' even with a blank name or login.
-            If tblUser.ChangeTracker.State <> Models.ObjectState.Deleted Then
+            If tblUser.ChangeTracker.State <> DataObject.Models.ObjectState.Deleted Then
                 If Me.txtUserName.FirstName = "" And Me.txtUserName.LastName = "" Then
                     ShowErrorMessage("Please enter the User's name", "User")
                     Return False
@@ -198,7 +198,7 @@ Partial Public Class frmUser
             ' for deleted records.
             tblUser.TelephoneNumber = Me.txtUserTelephone.Text
 
-            If CurDisplayType = formDisplayType.Edit AndAlso tblUser.ChangeTracker.State <> Models.ObjectState.Deleted Then
+            If CurDisplayType = formDisplayType.Edit AndAlso tblUser.ChangeTracker.State <> DataObject.Models.ObjectState.Deleted Then
                 ' This runs only when the edited user is the one signed in. The current user and
                 ' the SMTP sender address are replaced before the database save.
                 If tblUser.UserID = Common.CurrenttblUser.UserID Then
@@ -390,7 +390,7 @@ Partial Public Class frmUser
             Next
 
             If found = False Then
-                Dim UserRight = New Models.tblUserRight()
+                Dim UserRight = New DataObject.Models.tblUserRight()
                 UserRight.UserGroup = lvItem.Tag
                 UserRight.UserID = Me.tblUser.UserID
                 Me.tblUser.tblUserRights.Add(UserRight)
@@ -399,7 +399,7 @@ Partial Public Class frmUser
 
         ' The loop runs over a copy, so marking rights deleted cannot disturb the enumeration of
         ' tblUserRights.
-        Dim MydeletedUsrRts As New List(Of Models.tblUserRight)(Me.tblUser.tblUserRights)
+        Dim MydeletedUsrRts As New List(Of DataObject.Models.tblUserRight)(Me.tblUser.tblUserRights)
         For Each UsrRt In MydeletedUsrRts
             Dim found As Boolean = False
             For Each lvItem As ListViewItem In Me.lvAllocatedGroups.Items

@@ -46,7 +46,7 @@ Partial Public Class AnalysisDataCollection
                         Dim dsData As New DataSet
                         ' Stand-alone mode always goes through SqlClient, even when the connection
                         ' type is DMO.
-                        If (StandAloneMode = True) Or (ParentWorkspace.Connection.ConnectionType = Connection.ConnectionTypeEnum.SQLServer) Then
+                        If (AnalysisBase.StandAloneMode = True) Or (ParentWorkspace.Connection.ConnectionType = Connection.ConnectionTypeEnum.SQLServer) Then
                             Using sqlCon As New SqlClient.SqlConnection(ParentWorkspace.Connection.ConnectionString)
                                 ' Only the command text, type and timeout of sqlCmd are carried
                                 ' over to the adapter's own select command.
@@ -72,7 +72,7 @@ Partial Public Class AnalysisDataCollection
                         End If
 
                         'Read the schema information, Used to work out if fields are RTF
-                        If (StandAloneMode = True) Or (ParentWorkspace.Connection.ConnectionType = Connection.ConnectionTypeEnum.SQLServer) Then
+                        If (AnalysisBase.StandAloneMode = True) Or (ParentWorkspace.Connection.ConnectionType = Connection.ConnectionTypeEnum.SQLServer) Then
                             dsSchemaInfo = New DataSet()
                             Using sqlCon As New SqlClient.SqlConnection(ParentWorkspace.Connection.ConnectionString)
                                 ' The same command runs a second time on a new connection.

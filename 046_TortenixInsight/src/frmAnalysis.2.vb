@@ -31,7 +31,7 @@ Partial Public Class frmAnalysis
 ''' Opens a SQL result in a new workspace for one connection. Returns False after showing the
 ''' error.
 ''' </summary>
-Public Function Display(SQL As String, CommunicationInfo As CommunicationInfo, Optional TortenixInsightOption As TortenixInsightOptionEnum = TortenixInsightOptionEnum.InsightNone) As Boolean
+Public Overloads Function Display(SQL As String, CommunicationInfo As CommunicationInfo, Optional TortenixInsightOption As TortenixInsightOptionEnum = TortenixInsightOptionEnum.InsightNone) As Boolean
 	Try
 		AnalysisBase.StandAloneMode = False
 
@@ -100,7 +100,7 @@ End Function
 ''' <summary>
 ''' Same as the single-connection overload, except the caller's list is assigned as given.
 ''' </summary>
-Public Function Display(SQL As String, CommunicationList As List(Of CommunicationInfo), Optional TortenixInsightOption As TortenixInsightOptionEnum = TortenixInsightOptionEnum.InsightNone) As Boolean
+Public Overloads Function Display(SQL As String, CommunicationList As List(Of CommunicationInfo), Optional TortenixInsightOption As TortenixInsightOptionEnum = TortenixInsightOptionEnum.InsightNone) As Boolean
 	Try
 		AnalysisBase.StandAloneMode = False
 

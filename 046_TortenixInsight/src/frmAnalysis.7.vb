@@ -422,24 +422,24 @@ Partial Class frmAnalysis
                         tbManager.Ribbon.Tabs("Data").Groups("Datasource").Visible = True
 
                         ' With no SQL, the SQL view is switched off and the toggle on
-                        ' Console.tbManager, not this form's tbManager, is disabled.
+                        ' AnalysisBase.Console.tbManager, not this form's tbManager, is disabled.
                         If oWorkspace.SQL = "" Then
                             oDataCollection.EnableSQL = False
-                            Console.tbManager.Tools.Item("ShowHideSQL").SharedProps.Caption = "Show SQL"
-                            Console.tbManager.Tools.Item("ShowHideSQL").SharedProps.Enabled = False
+                            AnalysisBase.Console.tbManager.Tools.Item("ShowHideSQL").SharedProps.Caption = "Show SQL"
+                            AnalysisBase.Console.tbManager.Tools.Item("ShowHideSQL").SharedProps.Enabled = False
                         Else
-                            Console.tbManager.Tools.Item("ShowHideSQL").SharedProps.Enabled = True
+                            AnalysisBase.Console.tbManager.Tools.Item("ShowHideSQL").SharedProps.Enabled = True
                             If oDataCollection.EnableSQL Then
-                                Console.tbManager.Tools.Item("ShowHideSQL").SharedProps.Caption = "Hide SQL"
+                                AnalysisBase.Console.tbManager.Tools.Item("ShowHideSQL").SharedProps.Caption = "Hide SQL"
                             Else
-                                Console.tbManager.Tools.Item("ShowHideSQL").SharedProps.Caption = "Show SQL"
+                                AnalysisBase.Console.tbManager.Tools.Item("ShowHideSQL").SharedProps.Caption = "Show SQL"
                             End If
                         End If
 
                     Else
                         tbManager.Ribbon.Tabs("Data").Groups("Datasource").Visible = False
-                        Console.tbManager.Tools.Item("ShowHideSQL").SharedProps.Caption = "Show SQL"
-                        Console.tbManager.Tools.Item("ShowHideSQL").SharedProps.Enabled = False
+                        AnalysisBase.Console.tbManager.Tools.Item("ShowHideSQL").SharedProps.Caption = "Show SQL"
+                        AnalysisBase.Console.tbManager.Tools.Item("ShowHideSQL").SharedProps.Enabled = False
                     End If
 
                 ElseIf TypeOf (oDataCollection.tcDataCollection.SelectedTab.TabPage.Controls(0)) Is AnalysisChart Then

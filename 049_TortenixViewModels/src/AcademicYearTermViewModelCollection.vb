@@ -21,7 +21,7 @@ Public Class AcademicYearTermViewModelCollection
     End Sub
 
 #Region "Loading Data"
-    Private Sub LoadList(ByVal ServerReply As Core.ServerModelListReplyContext(Of AcademicYearTermModel))
+    Private Sub LoadList(ByVal ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of AcademicYearTermModel))
         ' On a failed reply the existing rows are kept. The selection step below still runs.
         If ServerReply.Success Then
             vmList.Clear()
@@ -61,7 +61,7 @@ Public Class AcademicYearTermViewModelCollection
     End Function
 #End Region
 #Region "Get an Item"
-    Public Async Function GetItem(ByVal ID As System.Guid) As Task(Of Core.ServerReplyContext)
+    Public Async Function GetItem(ByVal ID As System.Guid) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Dim _ServerreplyCase As New DataProxy.AcademicYearTermProxy
         Dim _ServerReply = Await _ServerreplyCase.GetAcademicYearTermAsync(ID)
         If _ServerReply.Success Then
@@ -84,7 +84,7 @@ Public Class AcademicYearTermViewModelCollection
 #End Region
 #Region "Get Items for FK"
 
-    Public Async Function GetItemsByAcademicYear(ByVal AcademicYear As Guid) As Task(Of Core.ServerModelListReplyContext(Of AcademicYearTermModel))
+    Public Async Function GetItemsByAcademicYear(ByVal AcademicYear As Guid) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of AcademicYearTermModel))
         Dim _ServerreplyCase As New DataProxy.AcademicYearTermProxy
         Dim _ServerReply = Await _ServerreplyCase.GetAcademicYearTermByAcademicYearAsync(AcademicYear)
         ' The reply is loaded even when it failed. The caller still gets it to check Success.
@@ -132,8 +132,8 @@ Public Class AcademicYearTermViewModelCollection
     ''' Any failure returns at once and skips the later steps. If nothing changed, the new empty
     ''' reply is returned.
     ''' </summary>
-    Public Async Function UpdateListAsync() As Task(Of Core.ServerReplyContext)
-        Dim ServerReply As New Core.ServerReplyContext
+    Public Async Function UpdateListAsync() As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
+        Dim ServerReply As New Tortenix.Xperios.Core.ServerReplyContext
         Dim _proxy As New AcademicYearTermProxy
         Dim _AcademicYearTermV3SyncModelList As New List(Of syncAcademicYearTermModel)
         Dim _DeletedVMItems As New List(Of Guid)

@@ -419,7 +419,7 @@ Public Class ActivityPlanYearViewModelCollection
   ''' and saving stops at the first failure.
   ''' </summary>
   Public Async Function UpdateActivityPlanYears() As Task(Of ServerReplyContext)
-    Dim reply As Tortenix.Core.ServerReplyContext
+    Dim reply As Tortenix.Xperios.Core.ServerReplyContext
     reply = Await Me.UpdateListAsync
     If Not reply.Success Then
       Return reply

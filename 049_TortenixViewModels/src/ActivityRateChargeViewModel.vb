@@ -902,14 +902,14 @@ Inherits Tortenix.Core.ViewModels.ListModifyItemBaseViewModel
 
 	#Region "BEGIN Special and Overriding GET/UPDATE/DELETE Actions"
 
-	Public Overrides Async Function GetItem(ID As System.Guid, Optional IncludeDependantsMask As Integer = 0) As System.Threading.Tasks.Task(Of Tortenix.Core.ServerReplyContext)
+	Public Overrides Async Function GetItem(ID As System.Guid, Optional IncludeDependantsMask As Integer = 0) As System.Threading.Tasks.Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 		' ID is stored before delegating, because the overload below reads Me.ID for the fetch.
 		Me.ID = ID
 		Return Await GetItem(IncludeDependantsMask)
 	End Function
 
 	Public Overrides Async Function GetItem(Optional ByVal IncludeDependantsMask As Integer = 0) _
-		As System.Threading.Tasks.Task(Of Tortenix.Core.ServerReplyContext)
+		As System.Threading.Tasks.Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
 		Me.IncludeDependantsMask = IncludeDependantsMask
 
@@ -954,7 +954,7 @@ Inherits Tortenix.Core.ViewModels.ListModifyItemBaseViewModel
 
 	End Function
 
-	Public Overrides Async Function Save() As System.Threading.Tasks.Task(Of Tortenix.Core.ServerReplyContext)
+	Public Overrides Async Function Save() As System.Threading.Tasks.Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 		' Each step runs only if the previous one succeeded, and the first failing reply is
 		' returned. The proxy is created only once validation and the before-update code pass, so
 		' UpdateLKData is reached only with a proxy assigned.

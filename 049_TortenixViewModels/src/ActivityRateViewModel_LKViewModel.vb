@@ -18,7 +18,7 @@ Partial Public Class ActivityRateViewModel
 		Get
 			Return New ActivityRateViewModel() With
 			{
-				.ItemModel = New Tortenix.Models.ActivityRateModel(),
+				.ItemModel = New Tortenix.Xperios.Models.ActivityRateModel(),
 				.LKViewModel = New LKActivityRateViewModel() With
 				{
 					.LKActivityRateModel = New Tortenix.Models.LKActivityRateModel()
@@ -46,14 +46,14 @@ Partial Public Class ActivityRateViewModel
 			
 	End Sub
 
-    Public Overrides Async Function GetItem(ByVal ID As Guid, Optional IncludeDependantsMask As Integer = 0) As Task(Of Tortenix.Core.ServerReplyContext)
+    Public Overrides Async Function GetItem(ByVal ID As Guid, Optional IncludeDependantsMask As Integer = 0) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         ' ID is set first because the parameterless overload reads it to fetch the record.
         Me.ID = ID 
         Return Await GetItem(IncludeDependantsMask)
     End Function
     
     ' the full function with read from the server
-    Public Overrides Async Function GetItem(Optional IncludeDependantsMask As Integer = 0) As Task(Of Tortenix.Core.ServerReplyContext)
+    Public Overrides Async Function GetItem(Optional IncludeDependantsMask As Integer = 0) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Me.IncludeDependantsMask = IncludeDependantsMask
         ' When no update is required, nothing is fetched and an empty reply is returned.
         If UpdateRequired()
@@ -62,14 +62,14 @@ Partial Public Class ActivityRateViewModel
             LookupsLoaded = Await LoadLookups()
             BeforeGetItem() 
             Dim ActivityRateProxy As New Tortenix.DataProxy.ActivityRateProxy()
-            Dim ServerReplyContext As Tortenix.Core.ServerModelReplyContext (Of Tortenix.Models.ActivityRateModel) = Await ActivityRateProxy.GetActivityRateAsync(ID, IncludeDependantsMask, False)
+            Dim ServerReplyContext As Tortenix.Xperios.Core.ServerModelReplyContext (Of Tortenix.Xperios.Models.ActivityRateModel) = Await ActivityRateProxy.GetActivityRateAsync(ID, IncludeDependantsMask, False)
             If ServerReplyContext.Success Then
                 ' A successful reply with no model is turned into a failed reply with a not-found
                 ' error.
                 If ServerReplyContext.Model Is Nothing Then 
                     ServerReplyContext.ResultInformation = ""
                     ServerReplyContext.Success = False
-                    ServerReplyContext.ErrorContext = New Tortenix.Core.ErrorContext($"ActivityRate with ID {ID} not found", "", "")
+                    ServerReplyContext.ErrorContext = New Tortenix.Xperios.Core.ErrorContext($"ActivityRate with ID {ID} not found", "", "")
                     Return ServerReplyContext.ToServerReplyContext
                 End If 
 
@@ -85,15 +85,15 @@ Partial Public Class ActivityRateViewModel
             End If   
             Return ServerReplyContext.ToServerReplyContext
         Else
-            Return New Tortenix.Core.ServerReplyContext()
+            Return New Tortenix.Xperios.Core.ServerReplyContext()
         End If
     End Function  
 
-    Public Overrides Async Function GetLookupItem() As Task(Of Tortenix.Core.ServerReplyContext)
+    Public Overrides Async Function GetLookupItem() As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         ' Only fetched when no lookup view model exists yet; otherwise an empty reply is returned.
         If LKViewModel Is Nothing
             Using PupilProxy As New Tortenix.DataProxy.PupilProxy()
-                Dim ServerReplyContext As Tortenix.Core.ServerModelListReplyContext(Of Tortenix.Models.LKPupilModel) = Await PupilProxy.PupilLookupByPupilIDAsync(ID, False)
+                Dim ServerReplyContext As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Models.LKPupilModel) = Await PupilProxy.PupilLookupByPupilIDAsync(ID, False)
                 If ServerReplyContext.Success Then
                     ' A successful reply is expected to hold at least one item; element 0 becomes
                     ' the lookup view model.
@@ -103,7 +103,7 @@ Partial Public Class ActivityRateViewModel
                 Return ServerReplyContext
             End Using
         Else
-            Return New Tortenix.Core.ServerReplyContext()
+            Return New Tortenix.Xperios.Core.ServerReplyContext()
         End If
     End Function
 
@@ -112,8 +112,8 @@ Partial Public Class ActivityRateViewModel
     ''' AfterUpdateUserCode, then sync lookups and accept changes last. Any failed step ends the
     ''' chain and its reply is returned.
     ''' </summary>
-    Public Overrides Async Function Save() As Task(Of Tortenix.Core.ServerReplyContext)
-		Dim ServerReplyContext As Tortenix.Core.ServerReplyContext = OKToSave()          
+    Public Overrides Async Function Save() As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
+		Dim ServerReplyContext As Tortenix.Xperios.Core.ServerReplyContext = OKToSave()          
 		If ServerReplyContext.Success Then
 		    StartScreenUpdate($"Updating {DisplayName}", 0)
 

@@ -37,7 +37,7 @@ Public Class ApplicationLineContactConsentViewModelCollection
     ''' A failed reply leaves the current items in place, but the selection reset below still
     ''' runs if items remain.
     ''' </summary>
-    Private Sub LoadList(ServerReply As Tortenix.Core.ServerModelListReplyContext(Of Tortenix.Models.ApplicationLineContactConsentModel))
+    Private Sub LoadList(ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Models.ApplicationLineContactConsentModel))
 
         If ServerReply.Success Then
             vmList.Clear()

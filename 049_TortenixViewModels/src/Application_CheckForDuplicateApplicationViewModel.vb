@@ -39,7 +39,7 @@ Public Class Application_CheckForDuplicateApplicationViewModelCollection
     ''' On a failed reply the earlier rows stay in place. Selection still runs whenever any rows
     ''' exist, including those kept rows.
     ''' </summary>
-    Private Sub LoadList(ByVal ServerReply As Core.ServerModelListReplyContext(Of Models.Application_CheckForDuplicateApplicationModel))
+    Private Sub LoadList(ByVal ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Models.Application_CheckForDuplicateApplicationModel))
         If ServerReply.Success = True Then
             vmList.Clear()
             For Each model In ServerReply.ModelList
@@ -91,11 +91,11 @@ Public Class Application_CheckForDuplicateApplicationViewModelCollection
     End Property
 
 
-    Public Overloads Async Function GetItems(ByVal ContactID As Guid, ByVal PupilID As Guid, ByVal ActivityID As Guid, ByVal PupilFirstName As String, ByVal PupilLastName As String, ByVal ServiceCategory As Integer) As Task(Of Core.ServerModelListReplyContext(Of Models.Application_CheckForDuplicateApplicationModel))
+    Public Overloads Async Function GetItems(ByVal ContactID As Guid, ByVal PupilID As Guid, ByVal ActivityID As Guid, ByVal PupilFirstName As String, ByVal PupilLastName As String, ByVal ServiceCategory As Integer) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of Models.Application_CheckForDuplicateApplicationModel))
 
         Dim DataProxy As New DataProxy.ApplicationProxy
 
-        Dim Reply As Core.ServerModelListReplyContext(Of Models.Application_CheckForDuplicateApplicationModel) = Await DataProxy.CheckForDuplicateApplicationAsync(ContactID, PupilID, ActivityID, PupilFirstName, PupilLastName, ServiceCategory, False)
+        Dim Reply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Models.Application_CheckForDuplicateApplicationModel) = Await DataProxy.CheckForDuplicateApplicationAsync(ContactID, PupilID, ActivityID, PupilFirstName, PupilLastName, ServiceCategory, False)
 
         ' The list is loaded before the reply is returned, so callers checking Success find
         ' the rows already in place.

@@ -39,7 +39,7 @@ Public Class Application_SelectPupilsByDebtorViewModelCollection
     ''' A failed reply keeps the earlier rows. Selection still runs whenever the list is
     ''' non-empty.
     ''' </summary>
-    Private Sub LoadList(ByVal ServerReply As Core.ServerModelListReplyContext(Of Models.Application_SelectPupilsByDebtorModel))
+    Private Sub LoadList(ByVal ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Models.Application_SelectPupilsByDebtorModel))
         If ServerReply.Success = True Then
             vmList.Clear()
             For Each model In ServerReply.ModelList
@@ -87,11 +87,11 @@ Public Class Application_SelectPupilsByDebtorViewModelCollection
     End Property
 
 
-    Public Overloads Async Function GetItems(ByVal Debtor As Guid) As Task(Of Core.ServerModelListReplyContext(Of Models.Application_SelectPupilsByDebtorModel))
+    Public Overloads Async Function GetItems(ByVal Debtor As Guid) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of Models.Application_SelectPupilsByDebtorModel))
 
         Dim DataProxy As New DataProxy.ApplicationProxy
 
-        Dim Reply As Core.ServerModelListReplyContext(Of Models.Application_SelectPupilsByDebtorModel) = Await DataProxy.SelectPupilsByDebtorAsync(Debtor, False)
+        Dim Reply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Models.Application_SelectPupilsByDebtorModel) = Await DataProxy.SelectPupilsByDebtorAsync(Debtor, False)
 
         ' Rows are loaded before returning, so callers checking Success see the list already
         ' updated.

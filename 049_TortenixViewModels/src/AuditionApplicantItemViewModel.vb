@@ -1,7 +1,7 @@
 Imports Tortenix.Core
 Imports Tortenix.Core.ViewModels.TortenixCoreEnums
 Imports Zendevio.Models.ScoobleEnsembleEnums
-Imports Tortenix.Core.VSEditorAttribute
+Imports Tortenix.Core.VSEditor
 Imports Tortenix.Core.ViewModels
 Imports Tortenix.Models.TortenixExceptions
 Imports Zendevio.Models

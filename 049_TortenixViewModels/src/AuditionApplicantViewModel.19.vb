@@ -37,7 +37,7 @@ Partial Public Class AuditionApplicantViewModel
     ParentCollection.ParentRecordCardViewModel.RefreshToolBar()
   End Sub
 
-  Private Async Function LoadLKAuditionApplicantItemsAsync() As System.Threading.Tasks.Task(Of Core.ServerReplyContext)
+  Private Async Function LoadLKAuditionApplicantItemsAsync() As System.Threading.Tasks.Task(Of Tortenix.Xperios.Core.ServerReplyContext)
     ' The flag is set only after a successful lookup, so a failed load is tried again on the next
     ' expand.
     If Not AuditionItemsLoaded Then
@@ -60,10 +60,10 @@ Partial Public Class AuditionApplicantViewModel
       AuditionApplicantItemViewModelCollection.RaisePropertyChanged(NameOf(AuditionApplicantItemViewModelCollection.vmFilteredList))
     End If
 
-    Return New Core.ServerReplyContext
+    Return New Tortenix.Xperios.Core.ServerReplyContext
   End Function
 
-  Public Async Function LoadAuditionApplicantAsync() As System.Threading.Tasks.Task(Of Core.ServerReplyContext)
+  Public Async Function LoadAuditionApplicantAsync() As System.Threading.Tasks.Task(Of Tortenix.Xperios.Core.ServerReplyContext)
     ' Lookups load only once the item itself has loaded.
     If ItemModel Is Nothing Then
       Dim ctx1 = Await GetItem(0)
@@ -99,7 +99,7 @@ Partial Public Class AuditionApplicantViewModel
         End If
       Next
     End If
-    Return New Core.ServerReplyContext
+    Return New Tortenix.Xperios.Core.ServerReplyContext
   End Function
 
   Public Enum vmAuditionApplicantListLookupEnum

@@ -16,13 +16,13 @@ Partial Public Class AuditionGenreViewModel
     ''' Sets the ID first, because the overload below fetches by Me.ID.
     ''' </summary>
     <System.Diagnostics.DebuggerStepThrough()> _
-    Public Async Overrides Function GetItem(ByVal ID As System.Guid, Optional ByVal IncludeDependantsMask As Integer = 0) As Task(Of Core.ServerReplyContext)
+    Public Async Overrides Function GetItem(ByVal ID As System.Guid, Optional ByVal IncludeDependantsMask As Integer = 0) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Me.ID = ID
         Return Await GetItem(IncludeDependantsMask)
     End Function
 
     <System.Diagnostics.DebuggerStepThrough()> _
-    Public Async Overrides Function GetItem(Optional ByVal IncludeDependantsMask As Integer = 0) As Task(Of Core.ServerReplyContext)
+    Public Async Overrides Function GetItem(Optional ByVal IncludeDependantsMask As Integer = 0) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Dim rcontext As ServerModelReplyContext(Of Models.AuditionGenreModel)
         Me.IncludeDependantsMask = IncludeDependantsMask
         ' When no update is required, a new reply is returned without calling the service.
@@ -56,7 +56,7 @@ Partial Public Class AuditionGenreViewModel
         Return rcontext.ToServerReplyContext
     End Function
     <System.Diagnostics.DebuggerStepThrough()> _
-    Public Overrides Async Function Save() As Task(Of Core.ServerReplyContext)
+    Public Overrides Async Function Save() As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         ' Order: validation, pre-update user code, service update, post-update user code, clearing
         ' Modified, then sync. Any failure stops the later steps.
         Dim rcontext As ServerReplyContext

@@ -657,17 +657,17 @@ Partial Public Class AuditionSubjectViewModel
     End Property
 
     ''' <param name="ID">The ID of the Audition Subject ViewModel to be Loaded</param>
-    Public Overrides Async Function GetItem(ByVal ID As Guid, Optional ByVal IncludeDependantsMask As Integer = Nothing) As Task(Of Tortenix.Core.ServerReplyContext)
+    Public Overrides Async Function GetItem(ByVal ID As Guid, Optional ByVal IncludeDependantsMask As Integer = Nothing) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         ' ID is set first because the overload below loads using Me.ID.
         Me.ID = ID
         Return Await GetItem(IncludeDependantsMask)
     End Function
 
-    Public Overrides Async Function GetItem(Optional ByVal IncludeDependantsMask As Integer = Nothing) As Task(Of Tortenix.Core.ServerReplyContext)
+    Public Overrides Async Function GetItem(Optional ByVal IncludeDependantsMask As Integer = Nothing) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Me.IncludeDependantsMask = IncludeDependantsMask
         ' When no update is needed, the service is not called and a new reply is returned as is.
         If Not UpdateRequired() Then
-            Return New Tortenix.Core.ServerReplyContext()
+            Return New Tortenix.Xperios.Core.ServerReplyContext()
         End If
 
         ' Only a standalone item loads its own lookup lists. Attached items read the subject list
@@ -679,14 +679,14 @@ Partial Public Class AuditionSubjectViewModel
 
         BeforeGetItem()
         Dim AuditionSubjectProxy As New AuditionSubjectProxy
-        Dim Reply As Tortenix.Core.ServerModelReplyContext(Of Tortenix.Models.AuditionSubjectModel) = Await AuditionSubjectProxy.GetAuditionSubjectAsync(ID, False)
+        Dim Reply As Tortenix.Xperios.Core.ServerModelReplyContext(Of Tortenix.Models.AuditionSubjectModel) = Await AuditionSubjectProxy.GetAuditionSubjectAsync(ID, False)
         If Reply.Success Then
             ' A successful call that returns no model is turned into a failure carrying a
             ' not-found message with the requested ID.
             If Reply.Model Is Nothing Then
                 Reply.ResultInformation = ""
                 Reply.Success = False
-                Reply.ErrorContext = New Tortenix.Core.ErrorContext(String.Format("AuditionSubject with ID {0} not found", Me.ID), "", "")
+                Reply.ErrorContext = New Tortenix.Xperios.Core.ErrorContext(String.Format("AuditionSubject with ID {0} not found", Me.ID), "", "")
                 Return Reply.ToServerReplyContext()
             Else
                 ' The model is assigned before LoadLinkedTables and AfterGetItem run, because both
@@ -703,8 +703,8 @@ Partial Public Class AuditionSubjectViewModel
     End Function
 
 #Region "Save Routines"
-    Public Overrides Async Function [Save]() As Task(Of Tortenix.Core.ServerReplyContext)
-        Dim Reply As Tortenix.Core.ServerReplyContext
+    Public Overrides Async Function [Save]() As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
+        Dim Reply As Tortenix.Xperios.Core.ServerReplyContext
         ' Each step runs only if the previous one succeeded, and the first failing reply is
         ' returned unchanged.
         Reply = OKToSave()

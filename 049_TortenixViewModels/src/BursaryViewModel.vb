@@ -248,7 +248,7 @@ Public Class BursaryViewModel
             If BursaryReply.Model Is Nothing Then
                 BursaryReply.ResultInformation = ""
                 BursaryReply.Success = False
-                BursaryReply.ErrorContext = New Tortenix.Core.ErrorContext($"Bursary with ID {ID} not found", "", "")
+                BursaryReply.ErrorContext = New Tortenix.Xperios.Core.ErrorContext($"Bursary with ID {ID} not found", "", "")
                 Return BursaryReply.ToServerReplyContext
             End If
 

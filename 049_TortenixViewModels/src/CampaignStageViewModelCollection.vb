@@ -46,7 +46,7 @@ Public Class CampaignStageViewModelCollection
 #Region " Methods "
 
 
-  Private Sub LoadList(ServerReply As Tortenix.Core.ServerModelListReplyContext(Of CampaignStageModel))
+  Private Sub LoadList(ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of CampaignStageModel))
 
     If ServerReply.Success Then
 
@@ -179,9 +179,9 @@ Public Class CampaignStageViewModelCollection
 
 #Region " Item List "
 
-  Public Async Function GetItemsByCampaign(ByVal Campaign As Guid) As Task(Of Tortenix.Core.ServerModelListReplyContext(Of CampaignStageModel))
+  Public Async Function GetItemsByCampaign(ByVal Campaign As Guid) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of CampaignStageModel))
 
-    Dim ServerReply As Tortenix.Core.ServerModelListReplyContext(Of CampaignStageModel)
+    Dim ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of CampaignStageModel)
 
     'get CampaignStage from from server
     Dim CampaignStageProxy As New CampaignStageProxy

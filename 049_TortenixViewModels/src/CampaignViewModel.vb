@@ -277,7 +277,7 @@ Public Class CampaignViewModel
         End Get
     End Property
 #Region "Loading Data"
-    Public Overrides Async Function GetItem(ID As Guid, Optional ByVal IncludeDependantsMask As Integer = 0) As Task(Of Tortenix.Core.ServerReplyContext)
+    Public Overrides Async Function GetItem(ID As Guid, Optional ByVal IncludeDependantsMask As Integer = 0) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         ' Sets the ID before delegating, because the other overload reads Me.ID.
         Me.ID = ID
         Return Await GetItem(IncludeDependantsMask)

@@ -2736,7 +2736,7 @@ Public ReadOnly Property Debtor_BlockAllCommunication As Boolean
 
 #Region "ProcessCommandAsync Override"
 
-    Public Overrides Async Function ProcessCommandAsync(Param As String) As Task(Of Tortenix.Core.CommandReplyContext)
+    Public Overrides Async Function ProcessCommandAsync(Param As String) As Task(Of Tortenix.Xperios.Core.CommandReplyContext)
         Dim Result As CommandReplyContext
         Dim Mgr As ContactActivityManager
         Select Case Param
@@ -2751,37 +2751,37 @@ Public ReadOnly Property Debtor_BlockAllCommunication As Boolean
 
                 ' The reply reports success once the panel call returns; nothing in the returned
                 ' value reflects what the panel showed.
-                Result = New Tortenix.Core.CommandReplyContext(True)
+                Result = New Tortenix.Xperios.Core.CommandReplyContext(True)
             Case "Fail1Email"
                 Mgr = New ContactActivityManager
                 ' Opens the first failed payment notice of the current line.
                 Mgr.DisplayActivityInPanel(ParentCollection.ParentContainerViewModel.DisplayPanelCollectionViewModel, Me.CardScheduleLineViewModelCollection.CurrentListViewModel.Fail1ContactActivityItem)
 
-                Result = New Tortenix.Core.CommandReplyContext(True)
+                Result = New Tortenix.Xperios.Core.CommandReplyContext(True)
             Case "Fail2Email"
                 Mgr = New ContactActivityManager
                 ' Opens the second failed payment notice of the current line.
                 Mgr.DisplayActivityInPanel(ParentCollection.ParentContainerViewModel.DisplayPanelCollectionViewModel, Me.CardScheduleLineViewModelCollection.CurrentListViewModel.Fail2ContactActivityItem)
 
-                Result = New Tortenix.Core.CommandReplyContext(True)
+                Result = New Tortenix.Xperios.Core.CommandReplyContext(True)
             Case "Fail3Email"
                 Mgr = New ContactActivityManager
                 ' Opens the third failed payment notice of the current line.
                 Mgr.DisplayActivityInPanel(ParentCollection.ParentContainerViewModel.DisplayPanelCollectionViewModel, Me.CardScheduleLineViewModelCollection.CurrentListViewModel.Fail3ContactActivityItem)
 
-                Result = New Tortenix.Core.CommandReplyContext(True)
+                Result = New Tortenix.Xperios.Core.CommandReplyContext(True)
             Case "Fail4Email"
                 Mgr = New ContactActivityManager
                 ' Opens the fourth failed payment notice of the current line.
                 Mgr.DisplayActivityInPanel(ParentCollection.ParentContainerViewModel.DisplayPanelCollectionViewModel, Me.CardScheduleLineViewModelCollection.CurrentListViewModel.Fail4ContactActivityItem)
 
-                Result = New Tortenix.Core.CommandReplyContext(True)
+                Result = New Tortenix.Xperios.Core.CommandReplyContext(True)
             Case "SuccessEmail"
                 Mgr = New ContactActivityManager
                 ' Opens the successful payment notice of the current line.
                 Mgr.DisplayActivityInPanel(ParentCollection.ParentContainerViewModel.DisplayPanelCollectionViewModel, Me.CardScheduleLineViewModelCollection.CurrentListViewModel.SuccessContactActivityItem)
 
-                Result = New Tortenix.Core.CommandReplyContext(True)
+                Result = New Tortenix.Xperios.Core.CommandReplyContext(True)
             Case Else
                 ' Any command that is not one of the six email commands is handled by the base
                 ' class, and its reply is returned unchanged.

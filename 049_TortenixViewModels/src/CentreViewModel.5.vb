@@ -15,7 +15,7 @@ Partial Public Class CentreViewModel
     ''' </summary>
     ''' <returns></returns>
     <DebuggerStepThrough()>
-    Public Overrides Async Function GetItem(Optional ByVal IncludeDependantsMask As Integer = 0) As Task(Of Core.ServerReplyContext)
+    Public Overrides Async Function GetItem(Optional ByVal IncludeDependantsMask As Integer = 0) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         ' Dependants to load into the view model
         Me.IncludeDependantsMask = IncludeDependantsMask
 
@@ -23,7 +23,7 @@ Partial Public Class CentreViewModel
         If Not Me.UpdateRequired() Then
             'No update required.
             ' We most likely have just been saving and don't need to hit the server for an update.
-            Return New Core.ServerReplyContext()
+            Return New Tortenix.Xperios.Core.ServerReplyContext()
         End If
 
         'Load the lookups before we proceed.  This will mean that when the changed event is called for the Lookupindex 
@@ -36,7 +36,7 @@ Partial Public Class CentreViewModel
         Dim proxy As New CentreProxy
 
         'Get the centre record
-        Dim RC As Core.ServerModelReplyContext(Of CentreModel) = Await proxy.GetCentreAsync(Me.ID, Me.IncludeContact, False)
+        Dim RC As Tortenix.Xperios.Core.ServerModelReplyContext(Of CentreModel) = Await proxy.GetCentreAsync(Me.ID, Me.IncludeContact, False)
 
         If RC.Success Then
             ' A successful reply with no model means the ID matched nothing, so it is turned into
@@ -44,7 +44,7 @@ Partial Public Class CentreViewModel
             If RC.Model Is Nothing Then
                 RC.ResultInformation = ""
                 RC.Success = False
-                RC.ErrorContext = New Core.ErrorContext(String.Format("Centre with ID {0} not found", Me.ID), "", "")
+                RC.ErrorContext = New Tortenix.Xperios.Core.ErrorContext(String.Format("Centre with ID {0} not found", Me.ID), "", "")
                 Return RC.ToServerReplyContext
             End If
 
@@ -73,11 +73,11 @@ Partial Public Class CentreViewModel
     ''' Runs at most once per view model: once LKViewModel is set, later calls return an empty reply
     ''' without contacting the server.
     ''' </summary>
-    Public Overrides Async Function GetLookupItem() As Task(Of Core.ServerReplyContext)
+    Public Overrides Async Function GetLookupItem() As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         'Get the Lookup Record
-        If Me.LKViewModel IsNot Nothing Then Return New Core.ServerReplyContext
+        If Me.LKViewModel IsNot Nothing Then Return New Tortenix.Xperios.Core.ServerReplyContext
 
-        Dim L_RC As Core.ServerModelListReplyContext(Of LKPupilModel)
+        Dim L_RC As Tortenix.Xperios.Core.ServerModelListReplyContext(Of LKPupilModel)
         Using L_Proxy As New PupilProxy
             L_RC = Await L_Proxy.PupilLookupByPupilIDAsync(Me.ID, False)
 
@@ -92,11 +92,11 @@ Partial Public Class CentreViewModel
 
 #End Region
 
-    Public Overrides Async Function Save() As Task(Of Core.ServerReplyContext)
+    Public Overrides Async Function Save() As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
         ' A failed check returns before StartScreenUpdate, so there is no screen update to end on
         ' this path.
-        Dim RC As Core.ServerReplyContext = Me.OKToSave()
+        Dim RC As Tortenix.Xperios.Core.ServerReplyContext = Me.OKToSave()
 
         If Not RC.Success Then
             Return RC

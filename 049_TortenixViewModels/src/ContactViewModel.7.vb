@@ -94,7 +94,7 @@ Partial Public Class ContactViewModel
         ItemModel.Notes_Reading = True
 
         Dim PDPP As New ContactProxy
-        Dim PSR As Core.ServerObjectReplyContext(Of String) = Await PDPP.GetContactNotesAsync(ContactID, False)
+        Dim PSR As Tortenix.Xperios.Core.ServerObjectReplyContext(Of String) = Await PDPP.GetContactNotesAsync(ContactID, False)
         If PSR.Success Then
             ItemModel.Notes_Read = True
             ItemModel.Notes = PSR.ReplyObject
@@ -120,7 +120,7 @@ Partial Public Class ContactViewModel
     Return Await GetItem(IncludeDependantsMask)
   End Function
 
-  Public Overrides Async Function GetItem(Optional ByVal IncludeDependantsMask As Integer = 0) As Task(Of Core.ServerReplyContext)
+  Public Overrides Async Function GetItem(Optional ByVal IncludeDependantsMask As Integer = 0) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
     Me.IncludeDependantsMask = IncludeDependantsMask
     ' When no update is needed, no proxy call is made and an empty reply is returned.
     If UpdateRequired() Then
@@ -132,7 +132,7 @@ Partial Public Class ContactViewModel
 
             'Call the data proxy method...
             Dim PDPP As New ContactProxy
-            Dim PSR As Core.ServerModelReplyContext(Of ContactModel) = Await PDPP.GetContactAsync(ID, False)
+            Dim PSR As Tortenix.Xperios.Core.ServerModelReplyContext(Of ContactModel) = Await PDPP.GetContactAsync(ID, False)
             If PSR.Success Then
 
 

@@ -252,9 +252,7 @@ Partial Public Class DLInvoiceLineViewModel
         End Set
     End Property
 
-    Public Property CommonTaskViewModel As CommonTaskViewModel = Nothing
 
-    Public Property PostAction As Action(Of DLInvoiceLineViewModel)
 
     Public Property PostTitle As String
         Get
@@ -426,7 +424,6 @@ Partial Public Class DLInvoiceLineViewModel
         End Get
     End Property
 
-    Public Property DLInvoiceViewModel As DLInvoiceViewModel
 
     Public Sub New(UseAs As UseAsEnum)
         'set the mode prior to calling the main view model initialisation sub

@@ -515,7 +515,7 @@ Partial Public Class DLInvoiceViewModel
 #Region "Server Methods"
 
   Public Overrides Async Function GetItem(ID As Guid _
-                                          , Optional IncludeDependantsMask As Integer = 0) As Task(Of Core.ServerReplyContext)
+                                          , Optional IncludeDependantsMask As Integer = 0) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
     ' The base GetItem receives only the mask, so ID must be assigned before that call.
     Me.ID = ID
     Dim context = Await MyBase.GetItem(IncludeDependantsMask)

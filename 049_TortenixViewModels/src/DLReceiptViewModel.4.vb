@@ -533,7 +533,7 @@ Partial Public Class DLReceiptViewModel
   ''' The ID is assigned before the base call because the base overload is given only the mask and
   ''' no ID. Moving the assignment after the Await would start the load without this ID set.
   ''' </summary>
-  Public Overrides Async Function GetItem(ByVal ID As Guid, Optional ByVal IncludeDependantsMask As Integer = 0) As System.Threading.Tasks.Task(Of Core.ServerReplyContext)
+  Public Overrides Async Function GetItem(ByVal ID As Guid, Optional ByVal IncludeDependantsMask As Integer = 0) As System.Threading.Tasks.Task(Of Tortenix.Xperios.Core.ServerReplyContext)
     Me.ID = ID
     Return Await MyBase.GetItem(IncludeDependantsMask)
   End Function

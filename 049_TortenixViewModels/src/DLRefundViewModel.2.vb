@@ -247,7 +247,6 @@ Partial Public Class DLRefundViewModel
 
 #Region "DLRefundLineViewModelCollection"
 
-    Public Property DLRefundLineViewModelCollection As DLRefundLineViewModelCollection
 
 
     Public Property CurrentDLRefundLineViewModel As DLRefundLineViewModel

@@ -796,9 +796,7 @@ Partial Public Class DLRefundViewModel
         End Get
     End Property
 
-    Public Property UseAs As UseAsEnum
 
-    Public Property CommonTaskViewModel As CommonTaskViewModel
 
 #End Region
 

@@ -15,16 +15,7 @@ Partial Public Class DLRefundViewModel
 
 #Region "FromJournal"
 
-    Private _Debtor_SelectFinancialSummaryViewModelCollection As Debtor_SelectFinancialSummaryViewModelCollection
 
-    Public Overloads Property Debtor_SelectFinancialSummaryViewModelCollection As Debtor_SelectFinancialSummaryViewModelCollection
-        Get
-            Return _Debtor_SelectFinancialSummaryViewModelCollection
-        End Get
-        Set(ByVal value As Debtor_SelectFinancialSummaryViewModelCollection)
-            _Debtor_SelectFinancialSummaryViewModelCollection = value
-        End Set
-    End Property
 
 #End Region
 
@@ -545,20 +536,7 @@ Partial Public Class DLRefundViewModel
 
 #Region "Code"
 
-    ''' <summary>
-    '''  DLInvoiceViewModel
-    ''' </summary>
-    ''' <remarks></remarks>
-    Private _DLInvoiceVewModel As DLInvoiceViewModel
 
-    Public Property DLInvoiceVewModel As DLInvoiceViewModel
-        Get
-            Return _DLInvoiceVewModel
-        End Get
-        Set(ByVal value As DLInvoiceViewModel)
-            _DLInvoiceVewModel = value
-        End Set
-    End Property
 
     ''' <summary>
     '''  Creates a new DLRefundViewModel instance representing the requirements of the view.

@@ -824,12 +824,12 @@ Public Class DashboardItemViewModel
     ''' <summary>
     ''' Sets the ID first because the parameterless overload loads whatever Me.ID holds.
     ''' </summary>
-    Public Overrides Async Function GetItem(ID As Guid, Optional IncludeDependantsMask As Integer = 0) As Task(Of Core.ServerReplyContext)
+    Public Overrides Async Function GetItem(ID As Guid, Optional IncludeDependantsMask As Integer = 0) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Me.ID = ID
         Return Await Me.GetItem(IncludeDependantsMask)
     End Function
 
-    Public Overrides Async Function GetItem(Optional IncludeDependantsMask As Integer = 0) As Task(Of Core.ServerReplyContext)
+    Public Overrides Async Function GetItem(Optional IncludeDependantsMask As Integer = 0) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
         'Indicate Which Dependants to Include
         Me.IncludeDependantsMask = IncludeDependantsMask
@@ -846,7 +846,7 @@ Public Class DashboardItemViewModel
 
         'Load Record from Database
         Dim proxy As New Tortenix.DataProxy.DashboardItemProxy
-        Dim rc As Core.ServerModelReplyContext(Of Tortenix.Models.DashboardItemModel) = Await proxy.GetDashboardItemAsync(Me.ID, False)
+        Dim rc As Tortenix.Xperios.Core.ServerModelReplyContext(Of Tortenix.Models.DashboardItemModel) = Await proxy.GetDashboardItemAsync(Me.ID, False)
         ' A successful reply with no model is turned into a failure here. Callers then see a
         ' not-found as Success = False with an error context.
         If rc.Success Then
@@ -879,7 +879,7 @@ Public Class DashboardItemViewModel
 
     End Function
 
-    Public Overrides Async Function GetLookupItem() As Task(Of Core.ServerReplyContext)
+    Public Overrides Async Function GetLookupItem() As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         If LKViewModel Is Nothing Then
             'Get Record
             Using proxy As New Tortenix.DataProxy.PupilProxy
@@ -898,7 +898,7 @@ Public Class DashboardItemViewModel
         Return New ServerReplyContext
     End Function
 
-    Public Overrides Async Function Save() As Task(Of Core.ServerReplyContext)
+    Public Overrides Async Function Save() As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Dim rc As ServerReplyContext = OKToSave()
         If rc.Success = False Then Return rc
 

@@ -1791,7 +1791,7 @@ Public Class DataPointEventViewModel
   ''' </summary>
   Private Async Sub ReadDataXML()
     Dim proxy As Tortenix.DataProxy.DataPointEventProxy
-    Dim retVal As Core.ServerObjectReplyContext(Of String)
+    Dim retVal As Tortenix.Xperios.Core.ServerObjectReplyContext(Of String)
     ItemModel.DataXML_Reading = True
     proxy = New DataProxy.DataPointEventProxy()
     retVal = Await proxy.GetDataPointEventDataXMLAsync(DataPointEvent, False)
@@ -1823,7 +1823,7 @@ Public Class DataPointEventViewModel
   ''' Sets the ID first, because the overload below loads whatever ID the view model currently
   ''' holds.
   ''' </summary>
-  Public Overrides Async Function GetItem(ID As Guid, Optional IncludeDependantsMask As Integer = 0) As Task(Of Tortenix.Core.ServerReplyContext)
+  Public Overrides Async Function GetItem(ID As Guid, Optional IncludeDependantsMask As Integer = 0) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
     Me.ID = ID
     Dim retVal = Await GetItem(IncludeDependantsMask)
     Return retVal
@@ -1833,9 +1833,9 @@ Public Class DataPointEventViewModel
   ''' This loads the record by the current ID. When UpdateRequired says no load is needed, it
   ''' returns a new default reply and leaves the view model untouched.
   ''' </summary>
-  Public Overrides Async Function GetItem(Optional IncludeDependantsMask As Integer = 0) As Task(Of Tortenix.Core.ServerReplyContext)
+  Public Overrides Async Function GetItem(Optional IncludeDependantsMask As Integer = 0) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
     Me.IncludeDependantsMask = IncludeDependantsMask
-    If (UpdateRequired() = False) Then Return New Core.ServerReplyContext()
+    If (UpdateRequired() = False) Then Return New Tortenix.Xperios.Core.ServerReplyContext()
     ' An item inside a collection gets its lookups with the list, so lookups are loaded here only
     ' for a standalone item.
     If (ParentCollection IsNot Nothing) Then
@@ -1853,7 +1853,7 @@ Public Class DataPointEventViewModel
         ' Cleared so that no leftover success text travels with the not-found failure.
         retVal.ResultInformation = ""
         retVal.Success = False
-        retVal.ErrorContext = New Core.ErrorContext($"DataPointEvent with ID {ID} not found", "", "")
+        retVal.ErrorContext = New Tortenix.Xperios.Core.ErrorContext($"DataPointEvent with ID {ID} not found", "", "")
         Return retVal.ToServerReplyContext()
       End If
       ' ItemModel is assigned before LoadLinkedTables and AfterGetItem so that both see the newly
@@ -1875,7 +1875,7 @@ Public Class DataPointEventViewModel
   ''' the first failure is returned. If AfterUpdateUserCode fails, the record is already saved on
   ''' the server but Modified stays True and no sync data is sent.
   ''' </summary>
-  Public Overrides Async Function Save() As Task(Of Tortenix.Core.ServerReplyContext)
+  Public Overrides Async Function Save() As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 		Dim rc = OKToSave()
     If (rc.Success = False) Then Return rc
     rc = Await BeforeUpdateUserCode()

@@ -523,7 +523,7 @@ Partial Public Class DatabaseManagerViewModel
         Dim UpdateMethodInfo As Reflection.MethodInfo
         Dim bValidateResult As Boolean
 
-        Dim result As Core.ServerObjectReplyContext(Of Boolean)
+        Dim result As Tortenix.Xperios.Core.ServerObjectReplyContext(Of Boolean)
 
         MethodInstance = ProxyHelper.GetProxyInstance(TableName)
 

@@ -8,7 +8,7 @@ Imports Tortenix.Core.ViewModels
 
 Partial Public Class DebtorViewModel
 
-	Inherits RecordCardBaseViewModel(Of Models.DebtorModel)
+	Inherits RecordCardBaseViewModel(Of Tortenix.Xperios.Models.DebtorModel)
 
 	Implements IContactTypeViewModel
 

@@ -4,7 +4,7 @@ Imports Tortenix.DataProxy
 Imports Tortenix.Models
 
 Partial Public Class DebtorViewModel
-	Inherits RecordCardBaseViewModel(Of Tortenix.Models.DebtorModel)
+	Inherits RecordCardBaseViewModel(Of Tortenix.Xperios.Models.DebtorModel)
 	Implements IContactTypeViewModel
 
 #Region "Command processing method"

@@ -8,9 +8,9 @@ Partial Public Class DebtorViewModel
 
 #Region "Update/Add, BeforeUpdateUserCode, AfterUpdateUserCode - .g.vb"
 
-    Public Overrides Async Function BeforeUpdateUserCode() As Threading.Tasks.Task(Of Core.ServerReplyContext)
+    Public Overrides Async Function BeforeUpdateUserCode() As Threading.Tasks.Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
-        Dim reply As Core.ServerReplyContext
+        Dim reply As Tortenix.Xperios.Core.ServerReplyContext
 
         reply = Await UpdateListAsync()
 
@@ -40,9 +40,9 @@ Partial Public Class DebtorViewModel
 
     End Function
 
-    Public Overrides Async Function AfterUpdateUserCode() As Threading.Tasks.Task(Of Core.ServerReplyContext)
+    Public Overrides Async Function AfterUpdateUserCode() As Threading.Tasks.Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
-        Dim reply As Core.ServerReplyContext
+        Dim reply As Tortenix.Xperios.Core.ServerReplyContext
 
         reply = Await UpdateListAsync()
 

@@ -5,7 +5,7 @@ Imports Tortenix.Core.ViewModels
 Imports Zendevio.ViewModels
 
 Partial Public Class DebtorViewModel
-    Inherits RecordCardBaseViewModel(Of Models.DebtorModel)
+    Inherits RecordCardBaseViewModel(Of Tortenix.Xperios.Models.DebtorModel)
     Implements IContactTypeViewModel
 
     Private FinanceManager As FinanceManager

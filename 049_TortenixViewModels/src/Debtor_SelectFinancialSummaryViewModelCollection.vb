@@ -36,7 +36,7 @@ Public Class Debtor_SelectFinancialSummaryViewModelCollection
     ''' <summary>
     ''' Runs only after a server call. On a failed reply the current rows are kept, not cleared.
     ''' </summary>
-    Private Sub LoadList(ServerReply As Core.ServerModelListReplyContext(Of Models.Debtor_SelectFinancialSummaryModel))
+    Private Sub LoadList(ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Models.Debtor_SelectFinancialSummaryModel))
         If ServerReply.Success Then
             vmList.Clear()
 
@@ -100,7 +100,7 @@ Public Class Debtor_SelectFinancialSummaryViewModelCollection
     ''' Get the complete list of Debtor_SelectFinancialSummary
     ''' </summary>
     <System.Diagnostics.DebuggerStepThrough()>
-    Public Async Function GetItems(Debtor As Guid) As Task(Of Core.ServerModelListReplyContext(Of Models.Debtor_SelectFinancialSummaryModel))
+    Public Async Function GetItems(Debtor As Guid) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of Models.Debtor_SelectFinancialSummaryModel))
 
         Dim DebtorProxy As New DataProxy.DebtorProxy
         Dim ServerReply = Await DebtorProxy.SelectFinancialSummaryAsync(Debtor, False)
@@ -133,7 +133,7 @@ Public Class Debtor_SelectFinancialSummaryViewModelCollection
     ''' </summary>
     ''' <returns>Server reply with the list of Debtor_SelectFinancialSummaryModel</returns>
     <System.Diagnostics.DebuggerStepThrough()>
-    Public Async Function SelectLookupFinancialSummaryAsync(Debtor As Guid) As Task(Of Core.ServerModelListReplyContext(Of Models.Debtor_SelectFinancialSummaryModel))
+    Public Async Function SelectLookupFinancialSummaryAsync(Debtor As Guid) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of Models.Debtor_SelectFinancialSummaryModel))
         Dim DebtorProxy As New DataProxy.DebtorProxy
         Dim ServerReply = Await DebtorProxy.SelectLookupFinancialSummaryAsync(Debtor)
         ' Lookup rows replace the list just as full rows do, so the two calls overwrite each

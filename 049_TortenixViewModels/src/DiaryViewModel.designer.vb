@@ -6,9 +6,9 @@ Imports System.Threading.Tasks
 Partial Public Class DiaryViewModel
   Inherits Tortenix.Core.ViewModels.ListModifyItemBaseViewModel
 
-  Public Overrides Async Function GetItem(Optional IncludeDependantsMask As Integer = 0) As Task(Of Core.ServerReplyContext)
+  Public Overrides Async Function GetItem(Optional IncludeDependantsMask As Integer = 0) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
     Me.IncludeDependantsMask = IncludeDependantsMask
-    If Not UpdateRequired() Then Return New Core.ServerReplyContext
+    If Not UpdateRequired() Then Return New Tortenix.Xperios.Core.ServerReplyContext
 
     If Me.ParentCollection Is Nothing Then
       LookupsLoaded = Await LoadLookups()
@@ -22,7 +22,7 @@ Partial Public Class DiaryViewModel
       If reply.Model Is Nothing Then
         reply.ResultInformation = ""
         reply.Success = False
-        reply.ErrorContext = New Core.ErrorContext($"Diary with ID {ID} not found", "", "")
+        reply.ErrorContext = New Tortenix.Xperios.Core.ErrorContext($"Diary with ID {ID} not found", "", "")
         Return reply.ToServerReplyContext
       Else
         Me.ItemModel = reply.Model
@@ -36,7 +36,7 @@ Partial Public Class DiaryViewModel
     Return reply.ToServerReplyContext
   End Function
 
-  Public Overrides Async Function Save() As Task(Of Core.ServerReplyContext)
+  Public Overrides Async Function Save() As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
     Dim Reply = OKToSave()
     If Reply.Success = False Then Return Reply
 

@@ -3,7 +3,7 @@ Imports Tortenix.DataProxy
 Imports Tortenix.Models
 
 Partial Public Class DiscountCodeViewModel
-        Inherits RecordCardBaseViewModel(Of Tortenix.Models.DiscountCodeModel)
+        Inherits RecordCardBaseViewModel(Of Tortenix.Xperios.Models.DiscountCodeModel)
 
 #Region "LK related"
 

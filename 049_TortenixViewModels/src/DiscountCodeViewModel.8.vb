@@ -4,7 +4,7 @@ Imports Tortenix.DataProxy
 Imports Tortenix.Models
 
 Partial Public Class DiscountCodeViewModel
-    Inherits RecordCardBaseViewModel(Of Tortenix.Models.DiscountCodeModel)
+    Inherits RecordCardBaseViewModel(Of Tortenix.Xperios.Models.DiscountCodeModel)
 
 #Region " Field Definitions "
 

@@ -501,7 +501,7 @@ Public Overrides Async Function GetItem(Optional ByVal IncludeDependantsMask As 
           If ServerReply.Model Is Nothing Then
               ServerReply.ResultInformation = ""
               ServerReply.Success = False
-              ServerReply.ErrorContext = New Tortenix.Core.ErrorContext("DocumentTemplateVersion with ID " & ID.ToString & " not found")
+              ServerReply.ErrorContext = New Tortenix.Xperios.Core.ErrorContext("DocumentTemplateVersion with ID " & ID.ToString & " not found")
               Return ServerReply.ToServerReplyContext
           End If
           ItemModel = ServerReply.Model

@@ -77,9 +77,9 @@ Public Class EnsembleViewModel
     ''' The log write runs on a pool thread and this method returns before it finishes. The version
     ''' is appended first, on the caller's thread, so it is already in the context when it is sent.
     ''' </summary>
-    Public Shared Sub LogError(ErrorContext As Tortenix.Core.ErrorContext)
+    Public Shared Sub LogError(ErrorContext As Tortenix.Xperios.Core.ErrorContext)
 
-        Dim mResp As Tortenix.Core.ServerReplyContext = Nothing
+        Dim mResp As Tortenix.Xperios.Core.ServerReplyContext = Nothing
         Dim mErrorProxy As New ErrorLogProxy
         With ErrorContext
             .AdditionalInformation = .AdditionalInformation & vbCrLf & " Version " & System.Reflection.Assembly.GetExecutingAssembly().GetName().Version.ToString
@@ -123,7 +123,7 @@ Public Class EnsembleViewModel
     End Sub
     Public Shared Sub LogError(Message As String, MethodName As String, AdditionalInormation As String)
 
-        Dim mErrorContext As Tortenix.Core.ErrorContext = New Tortenix.Core.ErrorContext() With {
+        Dim mErrorContext As Tortenix.Xperios.Core.ErrorContext = New Tortenix.Xperios.Core.ErrorContext() With {
             .Message = Message,
             .MethodName = MethodName,
             .AdditionalInformation = AdditionalInormation
@@ -133,7 +133,7 @@ Public Class EnsembleViewModel
 
     End Sub
     Public Shared Sub LogError(ex As Exception, MethodName As String, AdditionalInformation As String)
-        Dim mErrorContext As Tortenix.Core.ErrorContext = New Tortenix.Core.ErrorContext() With {
+        Dim mErrorContext As Tortenix.Xperios.Core.ErrorContext = New Tortenix.Xperios.Core.ErrorContext() With {
             .Message = ex.Message,
             .StackTrace = ex.StackTrace,
             .MethodName = MethodName,
@@ -152,13 +152,13 @@ Public Class EnsembleViewModel
     ''' ErrorContext.InnerErrorContext.InnerErrorContext. Each level is tagged with the outer
     ''' MethodName, and a missing stack trace is stored as an empty string.
     ''' </summary>
-    Private Shared Sub AddInnerError(ErrorContext As Tortenix.Core.ErrorContext, ex As Exception, MethodName As String)
+    Private Shared Sub AddInnerError(ErrorContext As Tortenix.Xperios.Core.ErrorContext, ex As Exception, MethodName As String)
         Dim mStackTrace As String = ""
         If ex.StackTrace IsNot Nothing Then
             mStackTrace = ex.StackTrace
         End If
 
-        ErrorContext.InnerErrorContext = New Tortenix.Core.ErrorContext() With {
+        ErrorContext.InnerErrorContext = New Tortenix.Xperios.Core.ErrorContext() With {
             .Message = ex.Message,
             .StackTrace = mStackTrace,
             .MethodName = MethodName

@@ -35,7 +35,7 @@ Partial Public Class EventDelegateViewModelCollection
 
 				' The withdrawal screen is only prepared when this succeeds; on failure this
 				' method still returns True and shows nothing itself.
-				Dim objServerReplyContext As Core.ServerReplyContext = Await Me.FinanceManager.PrepareForFinancialTransaction(Me.CurrentListViewModel)
+				Dim objServerReplyContext As Tortenix.Xperios.Core.ServerReplyContext = Await Me.FinanceManager.PrepareForFinancialTransaction(Me.CurrentListViewModel)
 
 				If (objServerReplyContext.Success) Then
 
@@ -103,7 +103,7 @@ Partial Public Class EventDelegateViewModelCollection
 	''' Loads one delegate, then leave reasons, then that delegate's event; each failure shows
 	''' an error and returns that step's reply.
 	''' </summary>
-	Public Async Function LoadDelegatesByID(ByVal EventDelegate As Guid) As Task(Of Core.ServerReplyContext)
+	Public Async Function LoadDelegatesByID(ByVal EventDelegate As Guid) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
 		Dim objEventDelegateProxy As EventDelegateProxy
 		Dim objServerLKModelReplyContext As ServerLKModelReplyContext(Of LKEventDelegateModel)
@@ -128,7 +128,7 @@ Partial Public Class EventDelegateViewModelCollection
 			End With
 			Dim vmSelected As EventDelegateViewModel = vmEventDelegate
 
-			Dim objServerReplyContext As Core.ServerReplyContext = Await vmSelected.GetItem(0)
+			Dim objServerReplyContext As Tortenix.Xperios.Core.ServerReplyContext = Await vmSelected.GetItem(0)
 
 			If (objServerReplyContext.Success) Then
 
@@ -184,7 +184,7 @@ Partial Public Class EventDelegateViewModelCollection
 	End Function
 
 
-	Public Async Function LoadDelegatesByEventAsync(ByVal EventID As Guid, ByVal FinanceManager As FinanceManager) As Task(Of Core.ServerReplyContext)
+	Public Async Function LoadDelegatesByEventAsync(ByVal EventID As Guid, ByVal FinanceManager As FinanceManager) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
 		' Assigned before the lookup so the caller's FinanceManager is kept even when the
 		' lookup fails.

@@ -61,7 +61,7 @@ Public Class EventExtra_SelectAvailabilityViewModel : Inherits Core.ViewModels.L
             ' A user-defined label takes precedence. Otherwise the language string is used, with
             ' the given default.
             If Not UserGetLabelDsc("EventExtra", Lbl) Then
-                Lbl = Core.Language.GetLanguageString("EventExtra", "Event Extra")
+                Lbl = Language.GetLanguageString("EventExtra", "Event Extra")
             End If
             Return Lbl
         End Get
@@ -131,7 +131,7 @@ Public Class EventExtra_SelectAvailabilityViewModel : Inherits Core.ViewModels.L
         Get
             Dim Lbl As String = ""
             If Not UserGetLabelDsc("Capacity", Lbl) Then
-                Lbl = Core.Language.GetLanguageString("Capacity", "Capacity")
+                Lbl = Language.GetLanguageString("Capacity", "Capacity")
             End If
             Return Lbl
         End Get
@@ -206,7 +206,7 @@ Public Class EventExtra_SelectAvailabilityViewModel : Inherits Core.ViewModels.L
         Get
             Dim Lbl As String = ""
             If Not UserGetLabelDsc("ExtraCount", Lbl) Then
-                Lbl = Core.Language.GetLanguageString("ExtraCount", "Extra Count")
+                Lbl = Language.GetLanguageString("ExtraCount", "Extra Count")
             End If
             Return Lbl
         End Get

@@ -31,7 +31,7 @@ Public Class EventExtra_SelectAvailabilityViewModelCollection : Inherits Torteni
 
 #Region "Load List"
 
-    Private Sub LoadList(ServerReply As Core.ServerModelListReplyContext(Of Models.EventExtra_SelectAvailabilityModel))
+    Private Sub LoadList(ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Models.EventExtra_SelectAvailabilityModel))
         If ServerReply.Success Then
             ' The list is cleared only on a successful reply, so a failed reply leaves the earlier
             ' items in place.
@@ -74,7 +74,7 @@ Public Class EventExtra_SelectAvailabilityViewModelCollection : Inherits Torteni
 
 #Region "GetItems"
     'Calls the Web API to return a list of EventExtra_SelectAvailabilityModel
-    Public Async Function GetItems(EventExtra As Guid) As Task(Of Core.ServerModelListReplyContext(Of Models.EventExtra_SelectAvailabilityModel))
+    Public Async Function GetItems(EventExtra As Guid) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of Models.EventExtra_SelectAvailabilityModel))
         Dim EventExtraProxy As New DataProxy.EventExtraProxy()
         Dim ServerReply = Await EventExtraProxy.SelectAvailabilityAsync(EventExtra, False)
         LoadList(ServerReply)

@@ -38,7 +38,7 @@ Public Class EventPaymentViewModelCollection
     ''' <summary>
     ''' Replaces the current view model list with the provided list of view model items
     ''' </summary>
-    Private Sub LoadList(ByVal ServerReply As Core.ServerModelListReplyContext(Of Tortenix.Models.EventPaymentModel))
+    Private Sub LoadList(ByVal ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Models.EventPaymentModel))
         If ServerReply.Success Then
 
             'If the environment is based on ViewModels then the ViewModel List will always reflect the data in the Model List
@@ -126,9 +126,9 @@ Public Class EventPaymentViewModelCollection
 #Region "Server Interface code"
 
 
-    Public Async Function GetItem(ByVal ID As Guid) As Task(Of Core.ServerReplyContext)
+    Public Async Function GetItem(ByVal ID As Guid) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Dim Proxy As New DataProxy.EventPaymentProxy
-        Dim Reply As Core.ServerModelReplyContext(Of Models.EventPaymentModel) = Await Proxy.GetEventPaymentAsync(ID, False)
+        Dim Reply As Tortenix.Xperios.Core.ServerModelReplyContext(Of Models.EventPaymentModel) = Await Proxy.GetEventPaymentAsync(ID, False)
         If Reply.Success Then
             ' A successful reply with no model leaves the current list, selection and lookups
             ' unchanged.
@@ -150,9 +150,9 @@ Public Class EventPaymentViewModelCollection
         Return Reply
     End Function
 
-    Public Async Function GetItemsByCardSchedule(ByVal CardSchedule As Guid) As Task(Of Core.ServerModelListReplyContext(Of Models.EventPaymentModel))
+    Public Async Function GetItemsByCardSchedule(ByVal CardSchedule As Guid) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of Models.EventPaymentModel))
         Dim Proxy As New DataProxy.EventPaymentProxy
-        Dim Reply As Core.ServerModelListReplyContext(Of Models.EventPaymentModel) = Await Proxy.GetEventPaymentByCardScheduleAsync(CardSchedule, False)
+        Dim Reply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Models.EventPaymentModel) = Await Proxy.GetEventPaymentByCardScheduleAsync(CardSchedule, False)
         'Any specific process goes here
         'By default the code replaces the ViewModel list with the new list from the server - standard behaviour
         LoadList(Reply)
@@ -161,9 +161,9 @@ Public Class EventPaymentViewModelCollection
         Return Reply
     End Function
 
-    Public Async Function GetItemsByCardTransaction(ByVal CardTransaction As Guid) As Task(Of Core.ServerModelListReplyContext(Of Models.EventPaymentModel))
+    Public Async Function GetItemsByCardTransaction(ByVal CardTransaction As Guid) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of Models.EventPaymentModel))
         Dim Proxy As New DataProxy.EventPaymentProxy
-        Dim Reply As Core.ServerModelListReplyContext(Of Models.EventPaymentModel) = Await Proxy.GetEventPaymentByCardTransactionAsync(CardTransaction, False)
+        Dim Reply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Models.EventPaymentModel) = Await Proxy.GetEventPaymentByCardTransactionAsync(CardTransaction, False)
         'Any specific process goes here
         'By default the code replaces the ViewModel list with the new list from the server - standard behaviour
         LoadList(Reply)
@@ -171,9 +171,9 @@ Public Class EventPaymentViewModelCollection
         Return Reply
     End Function
 
-    Public Async Function GetItemsByInvoiceTransID(ByVal InvoiceTransID As Guid) As Task(Of Core.ServerModelListReplyContext(Of Models.EventPaymentModel))
+    Public Async Function GetItemsByInvoiceTransID(ByVal InvoiceTransID As Guid) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of Models.EventPaymentModel))
         Dim Proxy As New DataProxy.EventPaymentProxy
-        Dim Reply As Core.ServerModelListReplyContext(Of Models.EventPaymentModel) = Await Proxy.GetEventPaymentByInvoiceTransIDAsync(InvoiceTransID, False)
+        Dim Reply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Models.EventPaymentModel) = Await Proxy.GetEventPaymentByInvoiceTransIDAsync(InvoiceTransID, False)
         'Any specific process goes here
         'By default the code replaces the ViewModel list with the new list from the server - standard behaviour
         LoadList(Reply)
@@ -181,9 +181,9 @@ Public Class EventPaymentViewModelCollection
         Return Reply
     End Function
 
-    Public Async Function GetItemsByEventDelegate(ByVal EventDelegate As Guid) As Task(Of Core.ServerModelListReplyContext(Of Models.EventPaymentModel))
+    Public Async Function GetItemsByEventDelegate(ByVal EventDelegate As Guid) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of Models.EventPaymentModel))
         Dim Proxy As New DataProxy.EventPaymentProxy
-        Dim Reply As Core.ServerModelListReplyContext(Of Models.EventPaymentModel) = Await Proxy.GetEventPaymentByEventDelegateAsync(EventDelegate, False)
+        Dim Reply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Models.EventPaymentModel) = Await Proxy.GetEventPaymentByEventDelegateAsync(EventDelegate, False)
         'Any specific process goes here
         'By default the code replaces the ViewModel list with the new list from the server - standard behaviour
         LoadList(Reply)
@@ -191,9 +191,9 @@ Public Class EventPaymentViewModelCollection
         Return Reply
     End Function
 
-    Public Async Function GetItemsByPaymentTransactionRef(ByVal PaymentTransactionRef As String) As Task(Of Core.ServerModelListReplyContext(Of Models.EventPaymentModel))
+    Public Async Function GetItemsByPaymentTransactionRef(ByVal PaymentTransactionRef As String) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of Models.EventPaymentModel))
         Dim Proxy As New DataProxy.EventPaymentProxy
-        Dim Reply As Core.ServerModelListReplyContext(Of Models.EventPaymentModel) = Await Proxy.GetEventPaymentByPaymentTransactionRefAsync(PaymentTransactionRef, False)
+        Dim Reply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Models.EventPaymentModel) = Await Proxy.GetEventPaymentByPaymentTransactionRefAsync(PaymentTransactionRef, False)
         'Any specific process goes here
         'By default the code replaces the ViewModel list with the new list from the server - standard behaviour
         LoadList(Reply)
@@ -204,9 +204,9 @@ Public Class EventPaymentViewModelCollection
     ''' <summary>
     ''' Updates any associated changes to the data held in the server
     ''' </summary>
-    Public Async Function UpdateListAsync() As Task(Of Core.ServerReplyContext)
+    Public Async Function UpdateListAsync() As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         ' When nothing is pending, no server call is made and this default reply is returned.
-        Dim Reply As New Core.ServerReplyContext
+        Dim Reply As New Tortenix.Xperios.Core.ServerReplyContext
         Dim Proxy As New DataProxy.EventPaymentProxy
 
         ' Deleted items are included, so they must stay in vmList until this save has run.

@@ -75,7 +75,7 @@ Partial Public Class EventViewModel
             If ModelContext.Model Is Nothing Then
                 ModelContext.ResultInformation = ""
                 ModelContext.Success = False
-                ModelContext.ErrorContext = New Tortenix.Core.ErrorContext(String.Format("Event with ID {0} not found", Me.ID), "", "")
+                ModelContext.ErrorContext = New Tortenix.Xperios.Core.ErrorContext(String.Format("Event with ID {0} not found", Me.ID), "", "")
                 Return ModelContext.ToServerReplyContext
             End If
             ' ItemModel must be assigned before the linked tables and the after-load hook run,

@@ -2,7 +2,7 @@ Imports Tortenix.Models
 Imports Tortenix.Core
 
 Partial Public Class EventViewModel
-    Inherits RecordCardBaseViewModel(Of Tortenix.Models.EventModel)
+    Inherits RecordCardBaseViewModel(Of Tortenix.Xperios.Models.EventModel)
 
     ''' <summary>
     ''' Sends this record's add, change or delete to the sync service, then brings the supplied

@@ -9,7 +9,7 @@ Imports System.Data.SqlClient
 
 Partial Public Class EventViewModel
 
-    Inherits RecordCardBaseViewModel(Of Tortenix.Models.EventModel)
+    Inherits RecordCardBaseViewModel(Of Tortenix.Xperios.Models.EventModel)
 
 
     Public Overrides Async Function ProcessCommandAsync(Param As String) As Task(Of CommandReplyContext)

@@ -3,7 +3,7 @@ Imports Tortenix.Core.ViewModels
 Imports Zendevio.ViewModels
 
 Partial Public Class EventViewModel
-    Inherits RecordCardBaseViewModel(Of Models.EventModel)
+    Inherits RecordCardBaseViewModel(Of Tortenix.Xperios.Models.EventModel)
 
 #Region "View Control Properties"
 

@@ -11,11 +11,6 @@ Partial Public Class EventViewModel
 
 #Region "LK Details"
 
-  ''' <summary>
-  ''' Lookup record every ServiceType_ property reads from; while it is Nothing, the
-  ''' reference-typed getters below return Nothing instead of throwing.
-  ''' </summary>
-  Public Property ServiceType_ServiceTypeLK As LKServiceTypeViewModel
 
 #End Region
 

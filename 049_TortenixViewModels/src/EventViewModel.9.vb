@@ -1,7 +1,7 @@
 Imports Tortenix.Core.ViewModels
 
 Partial Public Class EventViewModel
-    Inherits RecordCardBaseViewModel(Of Tortenix.Models.EventModel)
+    Inherits RecordCardBaseViewModel(Of Tortenix.Xperios.Models.EventModel)
 
 #Region "ViewModel Properties"
 

@@ -35,7 +35,7 @@ Public Class ExamBoardCentreViewModelCollection
     ''' </summary>
     ''' <param name="ServerReply"></param>
     ''' <remarks></remarks>
-    Private Sub LoadList(ServerReply As Core.ServerModelListReplyContext(Of ExamBoardCentreModel))
+    Private Sub LoadList(ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of ExamBoardCentreModel))
         If ServerReply.Success Then
 
             vmList.Clear()

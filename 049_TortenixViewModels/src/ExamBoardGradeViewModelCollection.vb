@@ -136,7 +136,7 @@ Public Class ExamBoardGradeViewModelCollection
 
 #Region "Server Access Methods-Selections"
 
-    Public Async Function GetItem(ID As Guid) As Task(Of Core.ServerReplyContext)
+    Public Async Function GetItem(ID As Guid) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
         Dim Proxy As New ExamBoardGradeProxy
         Dim ServerReply = Await Proxy.GetExamBoardGradeAsync(ID, False)
@@ -194,7 +194,7 @@ Public Class ExamBoardGradeViewModelCollection
 
     Public Async Function UpdateListAsync() As Task(Of ServerReplyContext)
 
-        Dim ServerReply As New Core.ServerReplyContext
+        Dim ServerReply As New Tortenix.Xperios.Core.ServerReplyContext
         Dim Proxy As New ExamBoardGradeProxy
 
         ' Add/Update

@@ -63,11 +63,11 @@ Partial Public Class ExamSessionApplicantViewModel
     ''' InvalidCastException if ItemModelBase holds another model type, and passes Nothing
     ''' through unchanged.
     ''' </summary>
-    Public Shadows Property ItemModel() As Models.ExamSessionApplicantModel
+    Public Shadows Property ItemModel() As Tortenix.Xperios.Models.ExamSessionApplicantModel
         Get
-            Return DirectCast(MyBase.ItemModelBase, Models.ExamSessionApplicantModel)
+            Return DirectCast(MyBase.ItemModelBase, Tortenix.Xperios.Models.ExamSessionApplicantModel)
         End Get
-        Set(value As Models.ExamSessionApplicantModel)
+        Set(value As Tortenix.Xperios.Models.ExamSessionApplicantModel)
             ' The value is stored in ItemModelBase, so the typed and untyped views always
             ' refer to the same object.
             MyBase.ItemModelBase = value

@@ -9,7 +9,7 @@ Partial Public Class ExamSessionApplicantViewModelCollection
 #Region "Public Methods"
 
 #Region "Asynchronous Methods"
-    Public Async Function GetItemsByDebtor(Debtor As Guid) As Task(Of Tortenix.Core.ServerModelListReplyContext(Of PCM.ExamSessionApplicantModel))
+    Public Async Function GetItemsByDebtor(Debtor As Guid) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of PCM.ExamSessionApplicantModel))
 
         With New Tortenix.DataProxy.ExamSessionApplicantProxy()
             Dim lrc = Await .GetExamSessionApplicantByDebtorAsync(Debtor, False)
@@ -28,8 +28,8 @@ Partial Public Class ExamSessionApplicantViewModelCollection
 #Region "Public Subs and Functions"
 
 #Region "Asynchronous Methods"
-    Public Overrides Async Function UpdateListAsync() As Task(Of Tortenix.Core.ServerReplyContext)
-        Dim lr As New Tortenix.Core.ServerReplyContext
+    Public Overrides Async Function UpdateListAsync() As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
+        Dim lr As New Tortenix.Xperios.Core.ServerReplyContext
         'Construct the proxy class for the web service
         With New Tortenix.DataProxy.ExamSessionApplicantProxy()
 

@@ -3,7 +3,7 @@ Imports Tortenix.Core.ViewModels.TortenixCoreEnums
 Imports Tortenix.Core
 
 Partial Public Class ExamSessionViewModel
-  Inherits RecordCardBaseViewModel(Of Models.ExamSessionModel)
+  Inherits RecordCardBaseViewModel(Of Tortenix.Xperios.Models.ExamSessionModel)
 
   ''' <summary>
   ''' This checkbox reflects whether ActivityLevel has a value. Unticking clears it, and ticking

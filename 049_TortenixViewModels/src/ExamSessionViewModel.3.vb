@@ -555,7 +555,6 @@ Partial Public Class ExamSessionViewModel
             End If
         End Get
     End Property
-    Private Property vmLK As ObservableCollection(Of ILKExamSessionViewModel)
     Public ReadOnly Property LKExamSessionViewModel As LKExamSessionViewModel
         Get
             ' Returns Nothing when no lookup view model is attached. CType throws

@@ -3,7 +3,7 @@ Imports Tortenix.Core.ViewModels
 Imports Tortenix.Core.ViewModels.TortenixCoreEnums
 
 Partial Public Class ExamSessionViewModel
-  Inherits RecordCardBaseViewModel(Of Models.ExamSessionModel)
+  Inherits RecordCardBaseViewModel(Of Tortenix.Xperios.Models.ExamSessionModel)
 
 #Region "Lookup Lists"
 

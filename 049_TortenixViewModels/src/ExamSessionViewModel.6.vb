@@ -7,7 +7,7 @@ Imports Tortenix.Models
 Imports System.Data.SqlClient
 
 Partial Public Class ExamSessionViewModel
-  Inherits RecordCardBaseViewModel(Of Tortenix.Models.ExamSessionModel)
+  Inherits RecordCardBaseViewModel(Of Tortenix.Xperios.Models.ExamSessionModel)
 
 #Region " Code "
 

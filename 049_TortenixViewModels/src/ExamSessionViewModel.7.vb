@@ -3,7 +3,7 @@ Imports Tortenix.Core
 Imports Tortenix.Models.Finance
 
 Partial Public Class ExamSessionViewModel
-  Inherits RecordCardBaseViewModel(Of Tortenix.Models.ExamSessionModel)
+  Inherits RecordCardBaseViewModel(Of Tortenix.Xperios.Models.ExamSessionModel)
 
 
 #Region "LK Viewmodels"
@@ -11,7 +11,6 @@ Partial Public Class ExamSessionViewModel
 #End Region
 
 #Region "Media"
-  Private Property MediaHasChanged As Boolean
 #End Region
 
 #Region "Lookups"
@@ -673,7 +672,7 @@ Partial Public Class ExamSessionViewModel
   Public Shared ReadOnly Property ExamSessionViewModel_DesignMode As ExamSessionViewModel
     Get
       Dim designViewModel As New ExamSessionViewModel()
-      Dim designModel As New Tortenix.Models.ExamSessionModel()
+      Dim designModel As New Tortenix.Xperios.Models.ExamSessionModel()
       designViewModel.ItemModel = designModel
       Dim designLKModel As New Tortenix.Models.LKExamSessionModel()
       Dim designLKViewModel As New LKExamSessionViewModel()

@@ -94,10 +94,10 @@ Partial Public Class ExamSessionViewModel
         End If
     End Function
 
-    Protected Overrides Function OKToSave() As Tortenix.Core.ServerReplyContext
+    Protected Overrides Function OKToSave() As Tortenix.Xperios.Core.ServerReplyContext
         ' The checks do not stop at the first failure, so one save attempt can record all
         ' three errors.
-        Dim tempReply As New Tortenix.Core.ServerReplyContext
+        Dim tempReply As New Tortenix.Xperios.Core.ServerReplyContext
         ' In Visual Basic a Nothing string compares equal to "", so an unset name is caught
         ' too.
         If Me.ExamSessionDsc = "" Then

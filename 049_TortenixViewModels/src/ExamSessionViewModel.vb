@@ -17,25 +17,15 @@ Partial Public Class ExamSessionViewModel
 
   Private Property vmLK As ObservableCollection(Of ILKExamSessionViewModel)
 
-  Private Property ExamSessionLK As List(Of LKExamSessionViewModel)
 
-  Private Property ServiceTypeLK As List(Of LKServiceTypeViewModel)
 
-  Private Property ActivitySectionLK As List(Of LKActivitySectionViewModel)
 
-  Private Property ActivityLevelLK As List(Of LKActivityLevelViewModel)
 
-  Private Property LedgerCodeLK As List(Of LKLedgerCodeViewModel)
 
-  Private Property ExamBoardLK As List(Of LKExamBoardViewModel)
 
-  Private Property VATCodeLK As List(Of LKVATCodeViewModel)
 
-  Private Property TortenixFormLK As List(Of LKTortenixFormViewModel)
 
-  Private Property DiscountCodeLK As List(Of LKDiscountCodeViewModel)
 
-  Private Property LeaveReasonLK As List(Of LKLeaveReasonViewModel)
 
 #End Region
 

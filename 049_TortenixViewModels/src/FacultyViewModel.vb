@@ -331,7 +331,7 @@ Public Class FacultyViewModel
             If returnvalue.Model Is Nothing Then
                 returnvalue.ResultInformation = ""
                 returnvalue.Success = False
-                returnvalue.ErrorContext = New Core.ErrorContext(String.Format("Faculty with ID {0} not found", ID), "", "")
+                returnvalue.ErrorContext = New Tortenix.Xperios.Core.ErrorContext(String.Format("Faculty with ID {0} not found", ID), "", "")
                 Return returnvalue.ToServerReplyContext
             End If
 

@@ -11,7 +11,7 @@ Partial Public Class FinanceManager
 
 #Region "Post Credit Adjustment"
 
-    Private Async Function PostDLAdjustmentCreditAsync(PostTransactionViewModel As PostTransactionViewModel) As Task(Of Tortenix.Core.ServerReplyContext)
+    Private Async Function PostDLAdjustmentCreditAsync(PostTransactionViewModel As PostTransactionViewModel) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
         ' A zero requested value posts nothing, but the summary refresh and the Modified flag
         ' below still run, and an empty reply is returned.
@@ -100,7 +100,7 @@ Partial Public Class FinanceManager
                 ' The schedule is only touched when the current schedule has status "A" or "H".
                 If PostTransactionViewModel.DLInvoiceViewModel.CardScheduleViewModelCollection.CurrentListViewModel IsNot Nothing AndAlso (PostTransactionViewModel.DLInvoiceViewModel.CardScheduleViewModelCollection.CurrentListViewModel.Status = "A" Or PostTransactionViewModel.DLInvoiceViewModel.CardScheduleViewModelCollection.CurrentListViewModel.Status = "H") Then
                     ' The schedule is loaded in full before it is held or changed.
-                    Dim LoadScheduleReplyContext As Tortenix.Core.ServerReplyContext = _
+                    Dim LoadScheduleReplyContext As Tortenix.Xperios.Core.ServerReplyContext = _
                         Await PostTransactionViewModel.DLInvoiceViewModel.CardScheduleViewModelCollection.CurrentListViewModel.GetItem(0)
 
                     If LoadScheduleReplyContext.Success = True Then
@@ -116,7 +116,7 @@ Partial Public Class FinanceManager
                             PostTransactionViewModel.DLInvoiceViewModel.CardScheduleViewModelCollection.CurrentListViewModel.Status = "H"
                             Me.ModifiedCardScheduleViewModelCollection.Add(PostTransactionViewModel.DLInvoiceViewModel.CardScheduleViewModelCollection.CurrentListViewModel.ItemModel)
                         Else
-                            Dim ChangeScheduleReplyContext As Tortenix.Core.ServerReplyContext = Await Me.ChangePaymentScheduleAsync(PostTransactionViewModel.PupilActivityViewModel, _
+                            Dim ChangeScheduleReplyContext As Tortenix.Xperios.Core.ServerReplyContext = Await Me.ChangePaymentScheduleAsync(PostTransactionViewModel.PupilActivityViewModel, _
                                               PostTransactionViewModel.DLInvoiceViewModel.CardScheduleViewModelCollection.CurrentListViewModel, PostTransactionViewModel.PostDebtor_SelectLedgerViewModel.TransValue.Value, _
                                               PostTransactionViewModel.OutstandingAmount, PostTransactionViewModel.CardScheduleAllocation, PostTransactionViewModel.PupilActivityViewModel.ActivityDebtor_Email, PostTransactionViewModel.DebtorEmailName)
 
@@ -147,7 +147,7 @@ Partial Public Class FinanceManager
 
         Me.ContainingUpdateableViewModel.Modified = True
 
-        Return New Tortenix.Core.ServerReplyContext
+        Return New Tortenix.Xperios.Core.ServerReplyContext
 
     End Function
 #End Region
@@ -159,8 +159,8 @@ Partial Public Class FinanceManager
     ''' step's reply is returned, so earlier failures do not show in the result. A null invoice
     ''' gives an empty reply.
     ''' </summary>
-    Private Async Function LoadDLInvoiceDetail(DLInvoiceViewModel As DLInvoiceViewModel) As Task(Of Tortenix.Core.ServerReplyContext)
-        Me.ServerReplyContext = New Tortenix.Core.ServerReplyContext
+    Private Async Function LoadDLInvoiceDetail(DLInvoiceViewModel As DLInvoiceViewModel) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
+        Me.ServerReplyContext = New Tortenix.Xperios.Core.ServerReplyContext
 
         If DLInvoiceViewModel IsNot Nothing Then
             If DLInvoiceViewModel.ItemModel Is Nothing Then

@@ -272,7 +272,7 @@ Public Class GroupEquipmentOrderViewModelCollection
     ''' </summary>
     Public Async Function UpdateListAsync() As Task(Of ServerReplyContext)
 
-        Dim ServerReply As New Core.ServerReplyContext
+        Dim ServerReply As New Tortenix.Xperios.Core.ServerReplyContext
 
         ' Save GroupEquipmentOrders
         Dim GroupEquipmentOrderProxy As New DataProxy.GroupEquipmentOrderProxy

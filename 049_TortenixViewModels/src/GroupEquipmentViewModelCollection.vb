@@ -29,7 +29,7 @@ Public Class GroupEquipmentViewModelCollection
 #End Region
 
 #Region "Methods"
-	Private Sub LoadList(ServerReply As Tortenix.Core.ServerModelListReplyContext(Of GroupEquipmentModel))
+	Private Sub LoadList(ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of GroupEquipmentModel))
 		If ServerReply.Success Then
 			vmList.Clear()
 			For Each eqmt In ServerReply.ModelList

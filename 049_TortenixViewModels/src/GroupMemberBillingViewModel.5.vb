@@ -400,17 +400,17 @@ Partial Public Class GroupMemberBillingViewModel
 
 #End Region
 
-	Public Overrides Async Function GetItem(ID As System.Guid, Optional IncludeDependantsMask As Integer = 0) As Task(Of Tortenix.Core.ServerReplyContext)
+	Public Overrides Async Function GetItem(ID As System.Guid, Optional IncludeDependantsMask As Integer = 0) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 		' The ID must be set before delegating, because the overload below fetches by Me.ID.
 		Me.ID = ID
 		Return Await Me.GetItem(IncludeDependantsMask)
 	End Function
 
-	Public Overrides Async Function GetItem(Optional IncludeDependantsMask As Integer = 0) As Task(Of Tortenix.Core.ServerReplyContext)
+	Public Overrides Async Function GetItem(Optional IncludeDependantsMask As Integer = 0) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 		Me.IncludeDependantsMask = IncludeDependantsMask
 		' No server call when no update is required; an empty reply context is returned.
 		If Not Me.UpdateRequired() Then
-			Return New Tortenix.Core.ServerReplyContext()
+			Return New Tortenix.Xperios.Core.ServerReplyContext()
 		End If
 		' Lookups are loaded here only for an item without a parent collection.
 		If Me.ParentCollection Is Nothing Then
@@ -418,14 +418,14 @@ Partial Public Class GroupMemberBillingViewModel
 		End If
 		Me.BeforeGetItem()
 		Dim proxy As New Tortenix.DataProxy.GroupMemberBillingProxy()
-		Dim reply As Tortenix.Core.ServerModelReplyContext(Of Tortenix.Models.GroupMemberBillingModel) = Await proxy.GetGroupMemberBillingAsync(Me.ID, False)
+		Dim reply As Tortenix.Xperios.Core.ServerModelReplyContext(Of Tortenix.Models.GroupMemberBillingModel) = Await proxy.GetGroupMemberBillingAsync(Me.ID, False)
 		If reply.Success Then
 			' A successful reply without a model is turned into a not-found failure. A failed
 			' reply is returned as is, and the item is left unchanged.
 			If reply.Model Is Nothing Then
 				reply.ResultInformation = ""
 				reply.Success = False
-				reply.ErrorContext = New Tortenix.Core.ErrorContext(String.Format("GroupMemberBilling with ID {0} not found", Me.ID), "", "")
+				reply.ErrorContext = New Tortenix.Xperios.Core.ErrorContext(String.Format("GroupMemberBilling with ID {0} not found", Me.ID), "", "")
 				Return reply.ToServerReplyContext()
 			End If
 			Me.ItemModel = reply.Model

@@ -369,7 +369,7 @@ Partial Public Class GroupMemberViewModel
     Public Shared ReadOnly Property GroupMemberViewModel_DesignMode As GroupMemberViewModel
         Get
             Dim designViewModel As New GroupMemberViewModel(New GroupMemberViewModelCollection(), True, Nothing, Nothing)
-            Dim designModel As New Tortenix.Models.GroupMemberModel()
+            Dim designModel As New Tortenix.Xperios.Models.GroupMemberModel()
             designViewModel.ItemModelBase = designModel
             Return designViewModel
         End Get

@@ -1,6 +1,6 @@
 Imports Tortenix.Core
 Imports Tortenix.Core.DataEnums
-Imports Tortenix.Core.BaseModel
+Imports Tortenix.Xperios.Core.BaseModel
 Imports Tortenix.Core.ViewModels
 Imports Tortenix.Core.ViewModels.BaseViewModel
 Imports Tortenix.Core.ViewModels.CommonViewModel

@@ -4,7 +4,7 @@ Imports Tortenix.DataProxy
 Imports Tortenix.Models
 
 Partial Public Class GroupViewModel
-    Inherits RecordCardBaseViewModel(Of Models.GroupModel)
+    Inherits RecordCardBaseViewModel(Of Tortenix.Xperios.Models.GroupModel)
 
 
 #Region "  View Actions  "
@@ -15,16 +15,16 @@ Partial Public Class GroupViewModel
     ''' </summary>
     ''' <returns>ServerReplyContext</returns>
     ''' <remarks></remarks>
-    Public Overrides Async Function GetLookupItem() As System.Threading.Tasks.Task(Of Tortenix.Core.ServerReplyContext)
+    Public Overrides Async Function GetLookupItem() As System.Threading.Tasks.Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
         ' Once the lookup record is loaded it is reused: no server call is made and a new
         ' reply context is returned instead.
         If Me.LKViewModel IsNot Nothing Then
-            Return New Core.ServerReplyContext
+            Return New Tortenix.Xperios.Core.ServerReplyContext
         End If
 
         Using PupilProxy As New PupilProxy
-            Dim LKGroupViewModelCollectionReplyContext As Core.ServerModelListReplyContext(Of Models.LKPupilModel)
+            Dim LKGroupViewModelCollectionReplyContext As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Models.LKPupilModel)
 
             ' The lookup is keyed on Me.ID and goes through the pupil proxy.
             LKGroupViewModelCollectionReplyContext = Await PupilProxy.PupilLookupByPupilIDAsync(Me.ID, False)
@@ -50,9 +50,9 @@ Partial Public Class GroupViewModel
     ''' </summary>
     ''' <returns>ServerReplyContext</returns>
     ''' <remarks></remarks>
-    Public Overrides Async Function Save() As System.Threading.Tasks.Task(Of Tortenix.Core.ServerReplyContext)
+    Public Overrides Async Function Save() As System.Threading.Tasks.Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
-        Dim ReplyContext As Core.ServerReplyContext
+        Dim ReplyContext As Tortenix.Xperios.Core.ServerReplyContext
 
         ' This check runs before StartScreenUpdate, so returning here leaves no screen update
         ' to end.

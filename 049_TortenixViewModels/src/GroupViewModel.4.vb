@@ -16,7 +16,7 @@ Imports Tortenix.Core
 Imports Tortenix.Core.ViewModels
 
 Partial Public Class GroupViewModel
-    Inherits RecordCardBaseViewModel(Of Tortenix.Models.GroupModel)
+    Inherits RecordCardBaseViewModel(Of Tortenix.Xperios.Models.GroupModel)
 
 #Region " Subviews "
 #End Region

@@ -35,7 +35,7 @@ Public Class HireAssignmentViewModelCollection
     ''' Builds the list only when the reply succeeded. On failure the existing items are kept, and a
     ''' selection is still made if any remain.
     ''' </summary>
-    Private Sub LoadList(ByVal ServerReply As Core.ServerModelListReplyContext(Of HireAssignmentModel))
+    Private Sub LoadList(ByVal ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of HireAssignmentModel))
         If ServerReply.Success Then
             vmList.Clear()
             For Each HireAssignmentModel As HireAssignmentModel In ServerReply.ModelList

@@ -111,7 +111,7 @@ Partial Public Class HireBillingViewModel
       End If 'If m_Package_PackageLK Is Nothing OrElse m_Package_PackageLK.ID <> Package Then
    End Function 'Public Async Function EnsurePackage_PackageLKLoaded() As Task
 
-   Public Async Function LoadDLInvoiceAsync() As Task(Of Core.ServerReplyContext)
+   Public Async Function LoadDLInvoiceAsync() As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
       ' With no TransID, the collection is left untouched and a new ServerReplyContext is
       ' returned.
       If Me.TransID IsNot Nothing Then
@@ -130,7 +130,7 @@ Partial Public Class HireBillingViewModel
          RaisePropertyChanged(NameOf(InvoiceDetailVisible))
          '***********************************************
       End If 'If Me.TransID IsNot Nothing Then
-      Return New Core.ServerReplyContext
-   End Function 'Public Async Function LoadDLInvoiceAsync() As Task(Of Core.ServerReplyContext)
+      Return New Tortenix.Xperios.Core.ServerReplyContext
+   End Function 'Public Async Function LoadDLInvoiceAsync() As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
 End Class 'Partial Public Class HireBillingViewModel

@@ -37,7 +37,7 @@ Public Class HireBillingViewModelCollection
     Me.ParentContainerViewModel = ParentContainerViewModel
   End Sub
 
-  Private Sub LoadList(ByVal ServerReply As Core.ServerModelListReplyContext(Of Tortenix.Models.HireBillingModel))
+  Private Sub LoadList(ByVal ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Models.HireBillingModel))
     If ServerReply.Success = True Then
       MyBase.vmList.Clear()
       'First go through and add all View Models to the collection
@@ -287,9 +287,9 @@ Public Class HireBillingViewModelCollection
   '''<list>
   ''' <item>Calls the Inherited RefreshItem as all functionality is handled there.</item>
   '''</list>
-  Public Async Function GetItem(ByVal ID As System.Guid) As Task(Of Core.ServerReplyContext)
+  Public Async Function GetItem(ByVal ID As System.Guid) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
     Dim sp As New HireBillingProxy
-    Dim spr As Core.ServerModelReplyContext(Of HireBillingModel) = Await sp.GetHireBillingAsync(ID, False)
+    Dim spr As Tortenix.Xperios.Core.ServerModelReplyContext(Of HireBillingModel) = Await sp.GetHireBillingAsync(ID, False)
     If spr.Success = True Then
       ' A successful reply without a model leaves the current list untouched, and lookups are then
       ' not loaded.
@@ -318,9 +318,9 @@ Public Class HireBillingViewModelCollection
   '''  <item>Pass the call to the server, with the ID passed to the Server method. Await the response from the Server</item>
   '''  <item>Load the ModelList using the LoadList Sub.</item> 
   ''' </list>
-  Public Async Function GetItemsByHireID(ByVal HireID As System.Guid) As Task(Of Core.ServerModelListReplyContext(Of HireBillingModel))
+  Public Async Function GetItemsByHireID(ByVal HireID As System.Guid) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of HireBillingModel))
     Dim sp As New HireBillingProxy
-    Dim spr As Core.ServerModelListReplyContext(Of HireBillingModel) = Await sp.GetHireBillingByHireIDAsync(HireID, False)
+    Dim spr As Tortenix.Xperios.Core.ServerModelListReplyContext(Of HireBillingModel) = Await sp.GetHireBillingByHireIDAsync(HireID, False)
     LoadList(spr)
 
     ' Lookups load even when the reply failed and LoadList changed nothing.
@@ -338,9 +338,9 @@ Public Class HireBillingViewModelCollection
   '''  <item>Pass the call to the server, with the ID passed to the Server method. Await the response from the Server</item>
   '''  <item>Load the ModelList using the LoadList Sub.</item> 
   ''' </list>
-  Public Async Function GetItemsByAcademicYear(ByVal AcademicYear As System.Guid) As Task(Of Core.ServerModelListReplyContext(Of HireBillingModel))
+  Public Async Function GetItemsByAcademicYear(ByVal AcademicYear As System.Guid) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of HireBillingModel))
     Dim sp As New HireBillingProxy
-    Dim spr As Core.ServerModelListReplyContext(Of HireBillingModel) = Await sp.GetHireBillingByAcademicYearAsync(AcademicYear, False)
+    Dim spr As Tortenix.Xperios.Core.ServerModelListReplyContext(Of HireBillingModel) = Await sp.GetHireBillingByAcademicYearAsync(AcademicYear, False)
     LoadList(spr)
 
     If Me.IsDependancyViewModel = False Then
@@ -357,9 +357,9 @@ Public Class HireBillingViewModelCollection
   '''  <item>Pass the call to the server, with the ID passed to the Server method. Await the response from the Server</item>
   '''  <item>Load the ModelList using the LoadList Sub.</item> 
   ''' </list>
-  Public Async Function GetItemsByBursary1(ByVal Bursary1 As System.Guid) As Task(Of Core.ServerModelListReplyContext(Of HireBillingModel))
+  Public Async Function GetItemsByBursary1(ByVal Bursary1 As System.Guid) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of HireBillingModel))
     Dim sp As New HireBillingProxy
-    Dim spr As Core.ServerModelListReplyContext(Of HireBillingModel) = Await sp.GetHireBillingByBursary1Async(Bursary1, False)
+    Dim spr As Tortenix.Xperios.Core.ServerModelListReplyContext(Of HireBillingModel) = Await sp.GetHireBillingByBursary1Async(Bursary1, False)
     LoadList(spr)
 
     If Me.IsDependancyViewModel = False Then
@@ -376,9 +376,9 @@ Public Class HireBillingViewModelCollection
   '''  <item>Pass the call to the server, with the ID passed to the Server method. Await the response from the Server</item>
   '''  <item>Load the ModelList using the LoadList Sub.</item> 
   ''' </list>
-  Public Async Function GetItemsByBursary2(ByVal Bursary2 As System.Guid) As Task(Of Core.ServerModelListReplyContext(Of HireBillingModel))
+  Public Async Function GetItemsByBursary2(ByVal Bursary2 As System.Guid) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of HireBillingModel))
     Dim sp As New HireBillingProxy
-    Dim spr As Core.ServerModelListReplyContext(Of HireBillingModel) = Await sp.GetHireBillingByBursary2Async(Bursary2, False)
+    Dim spr As Tortenix.Xperios.Core.ServerModelListReplyContext(Of HireBillingModel) = Await sp.GetHireBillingByBursary2Async(Bursary2, False)
     LoadList(spr)
 
     If Me.IsDependancyViewModel = False Then
@@ -395,9 +395,9 @@ Public Class HireBillingViewModelCollection
   '''  <item>Pass the call to the server, with the ID passed to the Server method. Await the response from the Server</item>
   '''  <item>Load the ModelList using the LoadList Sub.</item> 
   ''' </list>
-  Public Async Function GetItemsByRemission(ByVal Remission As System.Guid) As Task(Of Core.ServerModelListReplyContext(Of HireBillingModel))
+  Public Async Function GetItemsByRemission(ByVal Remission As System.Guid) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of HireBillingModel))
     Dim sp As New HireBillingProxy
-    Dim spr As Core.ServerModelListReplyContext(Of HireBillingModel) = Await sp.GetHireBillingByRemissionAsync(Remission, False)
+    Dim spr As Tortenix.Xperios.Core.ServerModelListReplyContext(Of HireBillingModel) = Await sp.GetHireBillingByRemissionAsync(Remission, False)
     LoadList(spr)
 
     If Me.IsDependancyViewModel = False Then
@@ -414,9 +414,9 @@ Public Class HireBillingViewModelCollection
   '''  <item>Pass the call to the server, with the ID passed to the Server method. Await the response from the Server</item>
   '''  <item>Load the ModelList using the LoadList Sub.</item> 
   ''' </list>
-  Public Async Function GetItemsByPackage(ByVal Package As System.Guid) As Task(Of Core.ServerModelListReplyContext(Of HireBillingModel))
+  Public Async Function GetItemsByPackage(ByVal Package As System.Guid) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of HireBillingModel))
     Dim sp As New HireBillingProxy
-    Dim spr As Core.ServerModelListReplyContext(Of HireBillingModel) = Await sp.GetHireBillingByPackageAsync(Package, False)
+    Dim spr As Tortenix.Xperios.Core.ServerModelListReplyContext(Of HireBillingModel) = Await sp.GetHireBillingByPackageAsync(Package, False)
     LoadList(spr)
 
     If Me.IsDependancyViewModel = False Then
@@ -437,8 +437,8 @@ Public Class HireBillingViewModelCollection
   '''  <item>Only these HireBilling Items which are Added,Removed or Changed are compiled into a List for processing.</item>
   '''  <item>If the list has items to process, then pass the list to the server for processing.</item>
   ''' </list>
-  Public Async Function UpdateListAsync() As Task(Of Core.ServerReplyContext)
-    Dim spr As New Core.ServerReplyContext
+  Public Async Function UpdateListAsync() As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
+    Dim spr As New Tortenix.Xperios.Core.ServerReplyContext
     Dim sp As New Tortenix.DataProxy.HireBillingProxy
 
     'Get the List that need updating
@@ -600,10 +600,10 @@ Public Class HireBillingViewModelCollection
 #Region "List Specific Commands: Children for LK Viewmodels"
 
   ''' <summary>Loads the Lookup Items of a Hire from the server into this List.</summary>
-  Public Async Function GetHireBillingLookupItems(ByVal HireID As System.Guid) As Task(Of Core.ServerReplyContext)
+  Public Async Function GetHireBillingLookupItems(ByVal HireID As System.Guid) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
     'Create Child Lookup Item View Models
     Dim sp2 As New Tortenix.DataProxy.HireBillingProxy
-    Dim spr2 As Core.ServerModelListReplyContext(Of Tortenix.Models.LKHireBillingModel) = Await sp2.HireBillingLookupByHireIDAsync(HireID, False)
+    Dim spr2 As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Models.LKHireBillingModel) = Await sp2.HireBillingLookupByHireIDAsync(HireID, False)
     If spr2.Success = True Then
       'The Server returned a List, so try and add all Items
       For Each ItemModel As Tortenix.Models.LKHireBillingModel In spr2.ModelList

@@ -1,5 +1,5 @@
 Imports Tortenix.Core
-Imports Tortenix.Core.BaseModel
+Imports Tortenix.Xperios.Core.BaseModel
 Imports Tortenix.Core.CoreFunctions
 Imports Tortenix.Core.DataEnums
 Imports Tortenix.Core.ViewModels

@@ -117,7 +117,7 @@ Partial Public Class HireViewModel
   '*****************************************************************************************************
 
   ''' <summary>Related LK table field (PupilNo) from the related LK record.</summary>
-  <Tortenix.Core.VSEditorAttribute("tblPupil", "PupilNo")>
+  <Tortenix.Core.VSEditor("tblPupil", "PupilNo")>
   Public ReadOnly Property PupilID_PupilNo() As Integer
     Get
       ' Design mode returns 1 so the designer shows a number without reading the related record.
@@ -169,7 +169,7 @@ Partial Public Class HireViewModel
   '*****************************************************************************************************
 
   ''' <summary>Related LK table field (LastName) from the related LK record.</summary>
-  <Tortenix.Core.VSEditorAttribute("tblContact", "LastName", MaxLength:=30)>
+  <Tortenix.Core.VSEditor("tblContact", "LastName", MaxLength:=30)>
   Public ReadOnly Property PupilID_LastName() As String
     Get
       ' This placeholder appears only in the designer. At run time the value comes from the
@@ -216,7 +216,7 @@ Partial Public Class HireViewModel
   '*****************************************************************************************************
 
   ''' <summary>Related LK table field (DietaryNeeds) from the related LK record.</summary>
-  <Tortenix.Core.VSEditorAttribute("tblPupil", "DietaryNeeds", MaxLength:=10000)>
+  <Tortenix.Core.VSEditor("tblPupil", "DietaryNeeds", MaxLength:=10000)>
   Public ReadOnly Property PupilID_DietaryNeeds() As String
     Get
       ' Design-mode text is fixed, so the designer never starts a load of the pupil record.
@@ -262,7 +262,7 @@ Partial Public Class HireViewModel
   '*****************************************************************************************************
 
   ''' <summary>Related LK table field (MedicalNotes) from the related LK record.</summary>
-  <Tortenix.Core.VSEditorAttribute("tblPupil", "MedicalNotes", MaxLength:=10000)>
+  <Tortenix.Core.VSEditor("tblPupil", "MedicalNotes", MaxLength:=10000)>
   Public ReadOnly Property PupilID_MedicalNotes() As String
     Get
       ' Design-mode text is fixed, so the designer never starts a load of the pupil record.
@@ -307,7 +307,7 @@ Partial Public Class HireViewModel
   '*****************************************************************************************************
 
   ''' <summary>Related LK table field (MedicalInformationXML) from the related LK record.</summary>
-  <Tortenix.Core.VSEditorAttribute("tblPupil", "MedicalInformationXML", MaxLength:=10000)>
+  <Tortenix.Core.VSEditor("tblPupil", "MedicalInformationXML", MaxLength:=10000)>
   Public ReadOnly Property PupilID_MedicalInformationXML() As String
     Get
       ' Design-mode text is fixed, so the designer never starts a load of the pupil record.
@@ -366,7 +366,7 @@ Partial Public Class HireViewModel
   '*****************************************************************************************************
 
   ''' <summary>Related LK table field (UPID) from the related LK record.</summary>
-  <Tortenix.Core.VSEditorAttribute("tblPupil", "UPID", MaxLength:=50)>
+  <Tortenix.Core.VSEditor("tblPupil", "UPID", MaxLength:=50)>
   Public ReadOnly Property PupilID_UPID() As String
     Get
       ' Design-mode text is fixed, so the designer never starts a load of the pupil record.
@@ -410,7 +410,7 @@ Partial Public Class HireViewModel
   '*****************************************************************************************************
 
   ''' <summary>Related LK table field (FreeSchoolMeals) from the related LK record.</summary>
-  <Tortenix.Core.VSEditorAttribute("tblPupil", "FreeSchoolMeals")>
+  <Tortenix.Core.VSEditor("tblPupil", "FreeSchoolMeals")>
   Public ReadOnly Property PupilID_FreeSchoolMeals() As Boolean
     Get
       ' Design mode shows False for this flag without touching the related record.
@@ -455,7 +455,7 @@ Partial Public Class HireViewModel
   '*****************************************************************************************************
 
   ''' <summary>Related LK table field (SEN) from the related LK record.</summary>
-  <Tortenix.Core.VSEditorAttribute("tblPupil", "SEN", MaxLength:=4)>
+  <Tortenix.Core.VSEditor("tblPupil", "SEN", MaxLength:=4)>
   Public ReadOnly Property PupilID_SEN() As String
     Get
       ' This placeholder is longer than the MaxLength of 4 declared above. It is only returned
@@ -500,7 +500,7 @@ Partial Public Class HireViewModel
   '*****************************************************************************************************
 
   ''' <summary>Related LK table field (LookedAfterChild) from the related LK record.</summary>
-  <Tortenix.Core.VSEditorAttribute("tblPupil", "LookedAfterChild")>
+  <Tortenix.Core.VSEditor("tblPupil", "LookedAfterChild")>
   Public ReadOnly Property PupilID_LookedAfterChild() As Boolean
     Get
       If Core.ViewModels.Bootstrapper.isDesignMode = True Then Return False
@@ -544,7 +544,7 @@ Partial Public Class HireViewModel
   '*****************************************************************************************************
 
   ''' <summary>Related LK table field (Adult) from the related LK record.</summary>
-  <Tortenix.Core.VSEditorAttribute("tblPupil", "Adult")>
+  <Tortenix.Core.VSEditor("tblPupil", "Adult")>
   Public ReadOnly Property PupilID_Adult() As Boolean
     Get
       If Core.ViewModels.Bootstrapper.isDesignMode = True Then Return False
@@ -586,7 +586,7 @@ Partial Public Class HireViewModel
   '*****************************************************************************************************
 
   ''' <summary>Related LK table field (DisabilityNote) from the related LK record.</summary>
-  <Tortenix.Core.VSEditorAttribute("tblPupil", "DisabilityNote", MaxLength:=10000)>
+  <Tortenix.Core.VSEditor("tblPupil", "DisabilityNote", MaxLength:=10000)>
   Public ReadOnly Property PupilID_DisabilityNote() As String
     Get
       ' Design-mode text is fixed, so the designer never starts a load of the pupil record.
@@ -629,7 +629,7 @@ Partial Public Class HireViewModel
   '*****************************************************************************************************
 
   ''' <summary>Related LK table field (Disability1) from the related LK record.</summary>
-  <Tortenix.Core.VSEditorAttribute("tblPupil", "Disability1")>
+  <Tortenix.Core.VSEditor("tblPupil", "Disability1")>
   Public ReadOnly Property PupilID_Disability1() As Guid?
     Get
       If Core.ViewModels.Bootstrapper.isDesignMode = True Then Return New Guid("00000000-0000-0000-0000-000000000000")
@@ -674,7 +674,7 @@ Partial Public Class HireViewModel
   '*****************************************************************************************************
 
   ''' <summary>Related LK table field (Disability2) from the related LK record.</summary>
-  <Tortenix.Core.VSEditorAttribute("tblPupil", "Disability2")>
+  <Tortenix.Core.VSEditor("tblPupil", "Disability2")>
   Public ReadOnly Property PupilID_Disability2() As Guid?
     Get
       If Core.ViewModels.Bootstrapper.isDesignMode = True Then Return New Guid("00000000-0000-0000-0000-000000000000")
@@ -716,7 +716,7 @@ Partial Public Class HireViewModel
   '*****************************************************************************************************
 
   ''' <summary>Related LK table field (Disability3) from the related LK record.</summary>
-  <Tortenix.Core.VSEditorAttribute("tblPupil", "Disability3")>
+  <Tortenix.Core.VSEditor("tblPupil", "Disability3")>
   Public ReadOnly Property PupilID_Disability3() As Guid?
     Get
       If Core.ViewModels.Bootstrapper.isDesignMode = True Then Return New Guid("00000000-0000-0000-0000-000000000000")
@@ -757,7 +757,7 @@ Partial Public Class HireViewModel
   '*****************************************************************************************************
 
   ''' <summary>Related LK table field (Disability4) from the related LK record.</summary>
-  <Tortenix.Core.VSEditorAttribute("tblPupil", "Disability4")>
+  <Tortenix.Core.VSEditor("tblPupil", "Disability4")>
   Public ReadOnly Property PupilID_Disability4() As Guid?
     Get
       If Core.ViewModels.Bootstrapper.isDesignMode = True Then Return New Guid("00000000-0000-0000-0000-000000000000")
@@ -798,7 +798,7 @@ Partial Public Class HireViewModel
   '*****************************************************************************************************
 
   ''' <summary>Related LK table field (Disability5) from the related LK record.</summary>
-  <Tortenix.Core.VSEditorAttribute("tblPupil", "Disability5")>
+  <Tortenix.Core.VSEditor("tblPupil", "Disability5")>
   Public ReadOnly Property PupilID_Disability5() As Guid?
     Get
       If Core.ViewModels.Bootstrapper.isDesignMode = True Then Return New Guid("00000000-0000-0000-0000-000000000000")
@@ -839,7 +839,7 @@ Partial Public Class HireViewModel
   '*****************************************************************************************************
 
   ''' <summary>Related LK table field (Disability6) from the related LK record.</summary>
-  <Tortenix.Core.VSEditorAttribute("tblPupil", "Disability6")>
+  <Tortenix.Core.VSEditor("tblPupil", "Disability6")>
   Public ReadOnly Property PupilID_Disability6() As Guid?
     Get
       If Core.ViewModels.Bootstrapper.isDesignMode = True Then Return New Guid("00000000-0000-0000-0000-000000000000")
@@ -880,7 +880,7 @@ Partial Public Class HireViewModel
   '*****************************************************************************************************
 
   ''' <summary>Related LK table field (Disability7) from the related LK record.</summary>
-  <Tortenix.Core.VSEditorAttribute("tblPupil", "Disability7")>
+  <Tortenix.Core.VSEditor("tblPupil", "Disability7")>
   Public ReadOnly Property PupilID_Disability7() As Guid?
     Get
       If Core.ViewModels.Bootstrapper.isDesignMode = True Then Return New Guid("00000000-0000-0000-0000-000000000000")
@@ -921,7 +921,7 @@ Partial Public Class HireViewModel
   '*****************************************************************************************************
 
   ''' <summary>Related LK table field (Disability8) from the related LK record.</summary>
-  <Tortenix.Core.VSEditorAttribute("tblPupil", "Disability8")>
+  <Tortenix.Core.VSEditor("tblPupil", "Disability8")>
   Public ReadOnly Property PupilID_Disability8() As Guid?
     Get
       If Core.ViewModels.Bootstrapper.isDesignMode = True Then Return New Guid("00000000-0000-0000-0000-000000000000")

@@ -706,7 +706,7 @@ Public Class InstrumentWB
         ProgressAction(rlist.Count, 0, "Resource Category")
         For Each u As ImportResourceCategory In rlist
           ProgressAction(0, -1, "")
-          Dim im As New Models.ResourceCategoryModel
+          Dim im As New Tortenix.Xperios.Models.ResourceCategoryModel
           im.ResourceCategory = u.ResourceCategory
           im.ResourceCategoryDsc = u.ResourceCategoryDsc
           im.ResourceCategoryType = "I"
@@ -763,7 +763,7 @@ Public Class InstrumentWB
         ProgressAction(calist.Count, 0, "Charges")
         For Each u As ImportActivityRate In calist
           ProgressAction(0, -1, "")
-          Dim im As New Models.ActivityRateModel
+          Dim im As New Tortenix.Xperios.Models.ActivityRateModel
           im.ActivityRate = u.ActivityRate
           im.ActivityRateDsc = u.ActivityRateDsc
           im.ActivityRateChargeBasis = "P"
@@ -781,7 +781,7 @@ Public Class InstrumentWB
         ProgressAction(rmlist.Count, 0, "Remissions")
         For Each u As ImportRemission In rmlist
           ProgressAction(0, -1, "")
-          Dim im As New Models.RemissionModel
+          Dim im As New Tortenix.Xperios.Models.RemissionModel
           im.Remission = u.Remission
           im.RemissionDsc = u.RemissionDsc
           ' New remissions are created with a value of zero.
@@ -852,7 +852,7 @@ Public Class InstrumentWB
           ProgressAction(dilist.Count, 0, "Debtors")
           For Each u As ImportDebtor In dilist
             ProgressAction(0, -1, "")
-            Dim im As New Models.DebtorModel
+            Dim im As New Tortenix.Xperios.Models.DebtorModel
             im.Debtor = u.Debtor
             im.AccountNo = u.AccountNo
             im.ContactModel = Nothing
@@ -887,7 +887,7 @@ Public Class InstrumentWB
               Dim rc = Await cp.UpdateContactAsync(cm, False)
               If Not rc.Success Then ErrorAction("Commit failed " + rc.ErrorContext.Message) : Return False
 
-              Dim im As New Models.PupilModel
+              Dim im As New Tortenix.Xperios.Models.PupilModel
               im.PupilID = u.PupilID
               im.Adult = u.Adult
               im.PupilNo = u.PupilNo
@@ -927,7 +927,7 @@ Public Class InstrumentWB
         ProgressAction(iplist.Count, 0, "Invoices")
         For Each u As ImportInvoice In iplist
           ProgressAction(0, -1, "")
-          Dim im As New Models.DLInvoiceModel
+          Dim im As New Tortenix.Xperios.Models.DLInvoiceModel
 
           im.TransID = u.TransID
           im.TransDate = u.TransDate
@@ -970,7 +970,7 @@ Public Class InstrumentWB
 
     ' The resource gets a fresh id here, and the hire assignment below points at this id.
     Dim hid As Guid = Guid.NewGuid
-    Dim rm As New Tortenix.Models.ResourceModel
+    Dim rm As New Tortenix.Xperios.Models.ResourceModel
     rm.ResourceID = hid
     rm.RefID = RefID
     rm.ResourceDsc = SerialNo
@@ -1003,7 +1003,7 @@ Public Class InstrumentWB
 
     If rm.ResourceStatus >= 3 Then
       Dim hrid As Guid = Guid.NewGuid
-      Dim rh As New Tortenix.Models.HireModel
+      Dim rh As New Tortenix.Xperios.Models.HireModel
       rh.HireID = hrid
       rh.ServiceType = Parent.HireServiceType
       rh.ApplicationDate = FromDate

@@ -116,7 +116,7 @@ Public Class IssueEventViewModel
             If ModelReplyContext.Model Is Nothing Then
                 ModelReplyContext.ResultInformation = ""
                 ModelReplyContext.Success = False
-                ModelReplyContext.ErrorContext = New Tortenix.Core.ErrorContext(String.Format("IssueEvent with ID {0} not found", ID), "", "")
+                ModelReplyContext.ErrorContext = New Tortenix.Xperios.Core.ErrorContext(String.Format("IssueEvent with ID {0} not found", ID), "", "")
                 Return ModelReplyContext.ToServerReplyContext()
             End If
             ' The model is assigned straight to ItemModel and bypasses the field setters, so

@@ -26,7 +26,7 @@ Public Class IssueEventViewModelCollection
     ''' On a failed reply the list is left as it was, but the selection below is still reset if the
     ''' list has entries.
     ''' </summary>
-    Private Sub LoadList(ByVal ServerReply As Core.ServerModelListReplyContext(Of Tortenix.Models.IssueEventModel))
+    Private Sub LoadList(ByVal ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.IssueEventModel))
         If ServerReply.Success = True Then
             Me.vmList.Clear()
             For Each prgItem In ServerReply.ModelList
@@ -43,7 +43,7 @@ Public Class IssueEventViewModelCollection
     ''' Replaces the collection object instead of clearing it, so the vmList and vmFilteredList
     ''' notifications below are what make bound views pick up the new instance.
     ''' </summary>
-    Public Sub LoadDependantList(ByVal ItemList As List(Of Models.IssueEventModel))
+    Public Sub LoadDependantList(ByVal ItemList As List(Of Tortenix.Xperios.Models.IssueEventModel))
         Me.vmList = New System.Collections.ObjectModel.ObservableCollection(Of IssueEventViewModel)
         For Each IssueEventModel In ItemList
             Dim vm = New IssueEventViewModel(Me, True) With
@@ -56,7 +56,7 @@ Public Class IssueEventViewModelCollection
         Me.RaisePropertyChanged("vmFilteredList")
     End Sub
 
-    Public Function Add(ByVal IssueEventModel As Models.IssueEventModel) As IssueEventViewModel
+    Public Function Add(ByVal IssueEventModel As Tortenix.Xperios.Models.IssueEventModel) As IssueEventViewModel
         Dim IssueEventViewModel As New IssueEventViewModel(Me, True)
         IssueEventViewModel.ID = IssueEventModel.IssueEventID
         IssueEventViewModel.ItemModelBase = IssueEventModel
@@ -173,9 +173,9 @@ Public Class IssueEventViewModelCollection
         Me.UseMasterDatabase = Me.OperationMode = TortenixEnums.OperationModeEnum.SupportIssue
     End Sub
 
-    Public Async Function GetItem(ByVal ID As Guid) As Task(Of Core.ServerReplyContext)
+    Public Async Function GetItem(ByVal ID As Guid) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Dim IssueEventProxy As New Tortenix.DataProxy.IssueEventProxy
-        Dim IssueEventModel As Core.ServerModelReplyContext(Of Models.IssueEventModel) = Await IssueEventProxy.GetIssueEventAsync(ID, False)
+        Dim IssueEventModel As Tortenix.Xperios.Core.ServerModelReplyContext(Of Tortenix.Xperios.Models.IssueEventModel) = Await IssueEventProxy.GetIssueEventAsync(ID, False)
 
         ' On failure, or when no model comes back, the current list is kept and the server reply
         ' is still returned.
@@ -193,7 +193,7 @@ Public Class IssueEventViewModelCollection
         End If
         Return IssueEventModel
     End Function
-    Public Async Function GetItemsByIssueID(ByVal IssueID As Guid) As Task(Of Core.ServerModelListReplyContext(Of Models.IssueEventModel))
+    Public Async Function GetItemsByIssueID(ByVal IssueID As Guid) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.IssueEventModel))
         Dim IssueEventProxy As New Tortenix.DataProxy.IssueEventProxy
         Dim LKItems = Await IssueEventProxy.GetIssueEventByIssueIDAsync(IssueID, False)
 
@@ -209,9 +209,9 @@ Public Class IssueEventViewModelCollection
     ''' Sync updates go first, then sync deletes, then the full update. A failure in either sync
     ''' step returns at once, so the later steps are not sent.
     ''' </summary>
-    Public Async Function UpdateListAsync() As Task(Of Core.ServerReplyContext)
+    Public Async Function UpdateListAsync() As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
-        Dim ServerReply As New Core.ServerReplyContext
+        Dim ServerReply As New Tortenix.Xperios.Core.ServerReplyContext
         Dim IssueEventProxy As New Tortenix.DataProxy.IssueEventProxy
         Dim SyncEventsToUpdate As New List(Of Models.syncIssueEventModel)
         Dim DeletedEvents As New List(Of Guid)
@@ -300,7 +300,7 @@ Public Class IssueEventViewModelCollection
     ''' <summary>
     ''' Unknown commands do nothing and still return success.
     ''' </summary>
-    Public Overrides Async Function ProcessCommandAsync(Param As String) As Task(Of Core.CommandReplyContext)
+    Public Overrides Async Function ProcessCommandAsync(Param As String) As Task(Of Tortenix.Xperios.Core.CommandReplyContext)
         Dim SubParam As String = Param
 
         Select Case SubParam
@@ -324,7 +324,7 @@ Public Class IssueEventViewModelCollection
                 Me.RaisePropertyChanged("PreviousAttachmentVisible")
                 Me.RaisePropertyChanged("NextAttachmentVisible")
         End Select
-        Return Await Task.FromResult(New Core.CommandReplyContext(True))
+        Return Await Task.FromResult(New Tortenix.Xperios.Core.CommandReplyContext(True))
     End Function
 #End Region
 
@@ -332,7 +332,7 @@ Public Class IssueEventViewModelCollection
     ''' Builds one view model per lookup item returned for the issue. It is the only server call
     ''' here that passes UseMasterDatabase.
     ''' </summary>
-    Public Async Function LoadLookupEventItemsAsync(IssueID As Guid) As Task(Of Core.ServerReplyContext)
+    Public Async Function LoadLookupEventItemsAsync(IssueID As Guid) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Dim IssueEventProxy As New Tortenix.DataProxy.IssueEventProxy
         Dim LKModel = Await IssueEventProxy.IssueEventLookupByIssueIDAsync(IssueID, Me.UseMasterDatabase)
         If LKModel.Success = True Then

@@ -10,7 +10,7 @@ Partial Public Class IssueViewModel
   ''' Each step runs only if the previous one succeeded, so the first failing reply is returned
   ''' and the later steps are skipped.
   ''' </summary>
-  Public Overrides Async Function Save() As Task(Of Core.ServerReplyContext)
+  Public Overrides Async Function Save() As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
     Dim result As ServerReplyContext = OKToSave()
 
     If result.Success Then
@@ -34,7 +34,7 @@ Partial Public Class IssueViewModel
 
     Return result
   End Function
-  Public Overrides Async Function GetItem(Optional ByVal IncludeDependantsMask As Integer = 0) As Task(Of Core.ServerReplyContext)
+  Public Overrides Async Function GetItem(Optional ByVal IncludeDependantsMask As Integer = 0) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
     ' Now, what should this actually do? Should it only determine that it is not already loaded, perhaps it only loads an existing loaded model? 
     ' This is a design choice. So a design choice of "Yes do special case stuff" is allowed to exist.
     Me.IncludeDependantsMask = IncludeDependantsMask
@@ -57,7 +57,7 @@ Partial Public Class IssueViewModel
         If result2.Model Is Nothing Then
           result2.ResultInformation = ""
           result2.Success = False
-          result2.ErrorContext = New Tortenix.Core.ErrorContext(
+          result2.ErrorContext = New Tortenix.Xperios.Core.ErrorContext(
                     String.Format("Issue with ID {0} not found", ID), "", "")
           Return result2.ToServerReplyContext
         Else

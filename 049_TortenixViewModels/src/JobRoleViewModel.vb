@@ -310,14 +310,14 @@ Public Class JobRoleViewModel
     ''' Get this ViewModel.
     ''' </summary>
     ''' <remarks></remarks>
-    Public Overrides Async Function GetItem(ID As Guid, Optional IncludeDependantsMask As Integer = 0) As Task(Of Tortenix.Core.ServerReplyContext)
+    Public Overrides Async Function GetItem(ID As Guid, Optional IncludeDependantsMask As Integer = 0) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         ' The ID is stored first because the other overload reads Me.ID for the server call.
         Me.ID = ID
         Return Await GetItem(IncludeDependantsMask)
 
     End Function
 
-    Public Overrides Async Function GetItem(Optional IncludeDependantsMask As Integer = 0) As Task(Of Tortenix.Core.ServerReplyContext)
+    Public Overrides Async Function GetItem(Optional IncludeDependantsMask As Integer = 0) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
         Dim _JobRoleProxy As JobRoleProxy
         Me.IncludeDependantsMask = IncludeDependantsMask
@@ -374,7 +374,7 @@ Public Class JobRoleViewModel
     ''' Load the Lookup Item
     ''' </summary>
     ''' <remarks></remarks>
-    Public Overrides Async Function GetLookupItem() As Task(Of Tortenix.Core.ServerReplyContext)
+    Public Overrides Async Function GetLookupItem() As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
         ' When a lookup view model is already attached nothing is loaded and a default reply is
         ' returned.
@@ -397,7 +397,7 @@ Public Class JobRoleViewModel
 
 #Region "Save Functions"
 
-    Public Overrides Async Function Save() As Task(Of Tortenix.Core.ServerReplyContext)
+    Public Overrides Async Function Save() As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         'Get OK to save
         Dim _serverReplyContext As ServerReplyContext = Me.OKToSave
 

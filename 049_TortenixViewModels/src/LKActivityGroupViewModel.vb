@@ -154,7 +154,7 @@ Public Class LKActivityGroupViewModel
 	''' On failure the current model is kept and the server's reply is converted; on success a new
 	''' context is returned instead of the reply.
 	''' </summary>
-	Public Async Function GetItem(ID As Guid) As Task(Of Core.ServerReplyContext)
+	Public Async Function GetItem(ID As Guid) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
 		Dim proxy As New DataProxy.ActivityGroupProxy
 		Dim reply = Await proxy.ActivityGroupLookupItemAsync(ID, False)
@@ -166,7 +166,7 @@ Public Class LKActivityGroupViewModel
 		' Properties read through the model, so they report the new item from the next read.
 		Me.LKActivityGroupModel = reply.Model
 
-		Return New Core.ServerReplyContext
+		Return New Tortenix.Xperios.Core.ServerReplyContext
 
 	End Function
 

@@ -79,7 +79,7 @@ Public Class LKActivityGroupViewModelCollection
 	End Sub
 
 	Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "",
-	   Optional UseMaster As Boolean = False) As Task(Of Core.ServerReplyContext)
+	   Optional UseMaster As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
 		Dim proxy As New DataProxy.ActivityGroupProxy
 		Dim reply = Await proxy.ActivityGroupLookupAsync(Predicate, UseMaster)

@@ -1598,7 +1598,7 @@ Public Class LKActivityPlanViewModel
     ''' reply is passed back and the model already held stays in place, so every field keeps showing
     ''' the earlier plan, or sample values if none was loaded.
     ''' </summary>
-    Public Overloads Async Function GetItem(ID As Guid) As Task(Of Core.ServerReplyContext)
+    Public Overloads Async Function GetItem(ID As Guid) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
         ' A new proxy is created for each call, and nothing is kept between lookups.
         Dim dp As New DataProxy.ActivityPlanProxy
@@ -1614,7 +1614,7 @@ Public Class LKActivityPlanViewModel
 
         ' On success a new reply context is returned; the proxy response is converted only on the
         ' failure path.
-        Return New Core.ServerReplyContext
+        Return New Tortenix.Xperios.Core.ServerReplyContext
 
     End Function
 

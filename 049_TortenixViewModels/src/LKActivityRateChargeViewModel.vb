@@ -193,7 +193,7 @@ Public Class LKActivityRateChargeViewModel
 
 #End Region
 
-    Public Async Function GetItem(ByVal ID As Guid) As Task(Of Core.ServerReplyContext)
+    Public Async Function GetItem(ByVal ID As Guid) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Dim proxy As New ActivityRateChargeProxy()
 
         ' The design-mode flag is passed so the proxy can take its own design-time path.
@@ -205,7 +205,7 @@ Public Class LKActivityRateChargeViewModel
         ' The model is replaced only on success, and the properties read it on each get.
         LKActivityRateChargeModel = response.Model
 
-        Return New Core.ServerReplyContext()
+        Return New Tortenix.Xperios.Core.ServerReplyContext()
     End Function
 
 End Class

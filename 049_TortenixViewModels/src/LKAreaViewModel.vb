@@ -167,7 +167,7 @@ Public Class LKAreaViewModel
 
 #Region " Service Broker Calls "
 
-    Public Overloads Async Function GetItem(ID As Guid) As Task(Of Core.ServerReplyContext)
+    Public Overloads Async Function GetItem(ID As Guid) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
         Dim Proxy As New DataProxy.AreaProxy()
         Dim Reply = Await Proxy.AreaLookupItemAsync(ID, False)
@@ -177,7 +177,7 @@ Public Class LKAreaViewModel
         If Not Reply.Success Then Return Reply.ToServerReplyContext
         LKAreaModel = Reply.Model
 
-        Return New Core.ServerReplyContext()
+        Return New Tortenix.Xperios.Core.ServerReplyContext()
 
     End Function
 

@@ -96,7 +96,7 @@ Public Class LKAssessmentViewModelCollection
 
 #Region " Service Broker Calls "
 
-    Public Overrides Async Function LoadLookupItemsAsync(Optional ByVal Predicate As String = "", Optional ByVal UseMaster As Boolean = False) As Task(Of Core.ServerReplyContext)
+    Public Overrides Async Function LoadLookupItemsAsync(Optional ByVal Predicate As String = "", Optional ByVal UseMaster As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
         Dim Proxy As New DataProxy.AssessmentProxy()
         Dim Reply = Await Proxy.AssessmentLookupAsync(Predicate, UseMaster)

@@ -87,7 +87,7 @@ Public Class LKAuditionItemTimeSlotViewModelCollection
 
 #Region "Methods"
 #Region "Lookup"
-    Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of Core.ServerReplyContext)
+    Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Dim proxy = New DataProxy.AuditionItemTimeSlotProxy
         Dim reply = Await proxy.AuditionItemTimeSlotLookupAsync(Predicate, UseMaster)
 
@@ -111,8 +111,8 @@ Public Class LKAuditionItemTimeSlotViewModelCollection
         Return reply
     End Function
 
-    Public Overrides Async Function InitialLoadLookupItemsAsync() As Task(Of Core.ServerReplyContext)
-        Dim reply As Core.ServerReplyContext = Await Task.FromResult(Of Core.ServerReplyContext)(New Core.ServerReplyContext)
+    Public Overrides Async Function InitialLoadLookupItemsAsync() As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
+        Dim reply As Tortenix.Xperios.Core.ServerReplyContext = Await Task.FromResult(Of Tortenix.Xperios.Core.ServerReplyContext)(New Tortenix.Xperios.Core.ServerReplyContext)
 
         Return reply
     End Function

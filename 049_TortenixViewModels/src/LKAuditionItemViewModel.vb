@@ -610,7 +610,7 @@ Public Class LKAuditionItemViewModel
     ''' ID means the parameter, not the ID property it shadows. On success it returns a fresh
     ''' ServerReplyContext rather than the server's reply.
     ''' </summary>
-    Public Async Function GetItem(ID As Guid) As Task(Of Core.ServerReplyContext)
+    Public Async Function GetItem(ID As Guid) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
         Dim AuditionItemProxy As New AuditionItemProxy
         ' The lookup is awaited, so the model is assigned only after the server answers.
@@ -621,7 +621,7 @@ Public Class LKAuditionItemViewModel
         ' Replacing the model changes what every value, visibility and display property below
         ' returns. Nothing in this method raises a change notification for them.
         LKAuditionItemModel = serverReply.Model
-        Return New Core.ServerReplyContext
+        Return New Tortenix.Xperios.Core.ServerReplyContext
 
     End Function
 

@@ -150,7 +150,7 @@ Public Class LKAuditionSubjectViewModel
 
         ' On success a fresh reply context is returned, so nothing from the server reply reaches
         ' the caller.
-        Return New Core.ServerReplyContext
+        Return New Tortenix.Xperios.Core.ServerReplyContext
     End Function
 
 End Class

@@ -982,7 +982,7 @@ Public Class LKAuditionViewModel : Inherits LKBaseViewModel : Implements ILKAudi
     ''' </summary>
     ''' <param name="ID">The Item ID</param>
     ''' <returns>a ServerReplyContext object that contains the operation status</returns>
-    Public Async Function GetItem(ID As Guid) As Threading.Tasks.Task(Of Core.ServerReplyContext)
+    Public Async Function GetItem(ID As Guid) As Threading.Tasks.Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         ' A new proxy is created on every call, so nothing from one fetch is kept on this object
         ' except the model it returns.
         Dim proxy As New Tortenix.DataProxy.AuditionProxy
@@ -999,7 +999,7 @@ Public Class LKAuditionViewModel : Inherits LKBaseViewModel : Implements ILKAudi
         Me.LKAuditionModel = oreply.Model
         ' A new ServerReplyContext is returned on success instead of the proxy's reply, so details
         ' carried by the proxy's reply are not passed back to the caller.
-        Return New Core.ServerReplyContext
+        Return New Tortenix.Xperios.Core.ServerReplyContext
     End Function
 #End Region
 

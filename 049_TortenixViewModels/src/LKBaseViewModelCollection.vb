@@ -122,7 +122,7 @@ Public MustInherit Class LKBaseViewModelCollection
 
 #Region " Populate "
 
-    Public MustOverride Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UserMaster As Boolean = False) As Task(Of Core.ServerReplyContext)
+    Public MustOverride Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UserMaster As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
     Public Overridable Async Function InitialLoadLookupItemsAsync() As Task(Of ServerReplyContext)
 

@@ -1,6 +1,6 @@
 Imports Zendevio.DataProxy
 Imports TortenixCore = Tortenix.Core
-Imports CheckVisibilityEnum = Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum
+Imports CheckVisibilityEnum = Tortenix.Xperios.Core.TortenixCoreEnums.CheckVisibilityEnum
 Imports Tortenix.DataProxy
 Imports Tortenix.Models
 Imports Zendevio.Models
@@ -775,7 +775,7 @@ Public Class LKBookerViewModel
         ' lookup is pending do not queue another one. It is never cleared, so a failed or offline
         ' lookup is not retried by this instance.
         ZendevioLoaded = True
-        Dim sr As TortenixCore.ServerReplyContext = New TortenixCore.ServerReplyContext
+        Dim sr As Tortenix.Xperios.Core.ServerReplyContext = New Tortenix.Xperios.Core.ServerReplyContext
         If ZendevioContactID Is Nothing = False Then
             Dim ZendevioProxy As ZendevioADProxy = New ZendevioADProxy()
             ' Only contacts in the Active state are read.
@@ -800,14 +800,14 @@ Public Class LKBookerViewModel
     ''' On failure the proxy's reply is returned and LKBookerModel is left unchanged. On success the
     ''' model is replaced and a new ServerReplyContext is returned.
     ''' </summary>
-    Overloads Async Function GetItem(ID As Guid) As Task(Of TortenixCore.ServerReplyContext)
+    Overloads Async Function GetItem(ID As Guid) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Dim LKBP As BookerProxy = New BookerProxy
         Dim result = Await LKBP.BookerLookupItemAsync(ID, False)
         If result.Success = False Then Return result.ToServerReplyContext
         ' LKBookerModel is a plain auto property, so this assignment raises no change notification
         ' for the fields that read it.
         LKBookerModel = result.Model
-        Return New TortenixCore.ServerReplyContext
+        Return New Tortenix.Xperios.Core.ServerReplyContext
     End Function
 #End Region
 

@@ -660,7 +660,7 @@ End Property
     ''' success. On failure the previous model, or Nothing, stays in place and the server's reply is
     ''' handed back as a ServerReplyContext so the caller can read the error.
     ''' </summary>
-    Public Async Function GetItem(ID As Guid) As Task(Of Core.ServerReplyContext) Implements ILKCardTransactionViewModel.GetItem
+    Public Async Function GetItem(ID As Guid) As Task(Of Tortenix.Xperios.Core.ServerReplyContext) Implements ILKCardTransactionViewModel.GetItem
 
         Dim dp As New DataProxy.CardTransactionProxy
         Dim context As ServerLKModelReplyContext(Of LKCardTransactionModel)
@@ -677,7 +677,7 @@ End Property
         ' them after this line.
         Me.LKCardTransactionModel = context.Model
 
-        Return New Core.ServerReplyContext
+        Return New Tortenix.Xperios.Core.ServerReplyContext
     End Function
 
 End Class

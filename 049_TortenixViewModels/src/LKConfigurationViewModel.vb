@@ -2814,7 +2814,7 @@ Public Class LKConfigurationViewModel
     ''' <summary>
     ''' Item Lookup
     ''' </summary>
-    Public Async Function GetItem(ID As Guid) As System.Threading.Tasks.Task(Of Tortenix.Core.ServerReplyContext) Implements ILKConfigurationViewModel.GetItem
+    Public Async Function GetItem(ID As Guid) As System.Threading.Tasks.Task(Of Tortenix.Xperios.Core.ServerReplyContext) Implements ILKConfigurationViewModel.GetItem
         ' Loads the configuration for the given ID and stores it as the backing model. A new
         ' proxy is created on every call, so no proxy state carries over between lookups.
         Dim cp As New DataProxy.ConfigurationProxy
@@ -2829,7 +2829,7 @@ Public Class LKConfigurationViewModel
         ' every value property falls back to its placeholder.
         LKConfigurationModel = cpr.Model
         'Finished
-        Return New Core.ServerReplyContext
+        Return New Tortenix.Xperios.Core.ServerReplyContext
     End Function
 
 

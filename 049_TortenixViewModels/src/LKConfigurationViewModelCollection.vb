@@ -73,7 +73,7 @@ Public Class LKConfigurationViewModelCollection : Inherits LKBaseViewModelCollec
         Dim RecordList = VMLK.Where(Function(LK) LK.ID = ID).FirstOrDefault()
         RecordList.LookupChanged("")
     End Sub
-    Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As System.Threading.Tasks.Task(Of Core.ServerReplyContext)
+    Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As System.Threading.Tasks.Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Dim LKProxy As New ConfigurationProxy
 
         Dim LKReplyContext = Await LKProxy.ConfigurationLookupAsync(Predicate, UseMaster)

@@ -1354,7 +1354,7 @@ Public Class LKDLInvoiceLineViewModel
     ''' returned as is. Exceptions from the proxy call are not caught here and reach the awaiting
     ''' caller.
     ''' </summary>
-    Public Async Function GetItem(ByVal ID As Guid) As Task(Of Core.ServerReplyContext)
+    Public Async Function GetItem(ByVal ID As Guid) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Dim oProxy As New DLInvoiceLineProxy()
         ' Await resumes on the captured synchronisation context when there is one, so the model
         ' assignment below runs there.

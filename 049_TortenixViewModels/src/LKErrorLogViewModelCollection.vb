@@ -42,7 +42,7 @@ Partial Public Class LKErrorLogViewModelCollection
         End Get
     End Property
 
-    Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of Tortenix.Core.ServerReplyContext)
+    Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Dim cp As New DataProxy.ErrorLogProxy
         Dim r = Await cp.ErrorLogLookupAsync(Predicate, UseMaster)
         If r.Success = False Then
@@ -123,8 +123,8 @@ Partial Public Class LKErrorLogViewModelCollection
             "You can also start typing a date to filter the list of errors by their creation date or enter an '!' followed by the first few letters of a users last name to filter errors by user"
     End Function
 
-    Public Overrides Async Function InitialLoadLookupItemsAsync() As Task(Of Tortenix.Core.ServerReplyContext)
-        Dim r As New Tortenix.Core.ServerReplyContext
+    Public Overrides Async Function InitialLoadLookupItemsAsync() As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
+        Dim r As New Tortenix.Xperios.Core.ServerReplyContext
 
         Return r
     End Function

@@ -228,7 +228,7 @@ Public Class LKEthnicGroupViewModel
     ''' On failure the server reply is returned and the current model is left unchanged. On
     ''' success the model is replaced and an empty reply context is returned.
     ''' </summary>
-    Public Async Function GetItem(ID As Guid) As System.Threading.Tasks.Task(Of Core.ServerReplyContext)
+    Public Async Function GetItem(ID As Guid) As System.Threading.Tasks.Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         If True Then
             Dim Proxy As New Tortenix.DataProxy.EthnicGroupProxy
             Dim Reply = Await Proxy.EthnicGroupLookupItemAsync(ID, False)
@@ -238,7 +238,7 @@ Public Class LKEthnicGroupViewModel
                 Me.LKEthnicGroupModel = Reply.Model
             End If
         End If
-        Return New Core.ServerReplyContext
+        Return New Tortenix.Xperios.Core.ServerReplyContext
     End Function
 
 End Class

@@ -99,7 +99,7 @@ Public Class LKEventDelegateExtraViewModelCollection
         Me.vmLK = Nothing
     End Sub
 
-    Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of Core.ServerReplyContext)
+    Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         'Call the server reply to get a listing of all the items
         Dim Proxy As New Tortenix.DataProxy.EventDelegateExtraProxy
         Dim Reply = Await Proxy.EventDelegateExtraLookupAsync(Predicate, UseMaster)
@@ -123,9 +123,9 @@ Public Class LKEventDelegateExtraViewModelCollection
         Return Reply
     End Function
 
-    Public Overrides Async Function InitialLoadLookupItemsAsync() As Task(Of Core.ServerReplyContext)
+    Public Overrides Async Function InitialLoadLookupItemsAsync() As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         ' No initial load happens here. Items are fetched on demand through vmFilteredLK.
-        Return Await System.Threading.Tasks.Task.FromResult(Of Core.ServerReplyContext)(New Core.ServerReplyContext)
+        Return Await System.Threading.Tasks.Task.FromResult(Of Tortenix.Xperios.Core.ServerReplyContext)(New Tortenix.Xperios.Core.ServerReplyContext)
     End Function
 
 

@@ -99,7 +99,7 @@ Public Class LKEventExtraViewModelCollection
     End Sub
 
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "",
-                                                         Optional UseMaster As Boolean = False) As Task(Of Core.ServerReplyContext)
+                                                         Optional UseMaster As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         '*****************************
         'Now begin the load process
         '*****************************

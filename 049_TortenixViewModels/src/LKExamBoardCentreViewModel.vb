@@ -104,7 +104,7 @@ Public Class LKExamBoardCentreViewModelCollection
     ''' A failed lookup still replaces vmLK with an empty collection, so bindings never keep the
     ''' previous list. The reply is returned either way so the caller can check Success.
     ''' </summary>
-    Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As System.Threading.Tasks.Task(Of Core.ServerReplyContext)
+    Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As System.Threading.Tasks.Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
         Dim LKProxy As New ExamBoardCentreProxy
         Dim sRC = Await LKProxy.ExamBoardCentreLookupAsync(Predicate, UseMaster)
@@ -301,7 +301,7 @@ Public Class LKExamBoardCentreViewModel
     ''' On failure, the failed reply is returned and the current model is kept. On success, the
     ''' model is replaced and a new ServerReplyContext is returned.
     ''' </summary>
-    Public Async Function GetItem(ID As Guid) As Task(Of Core.ServerReplyContext)
+    Public Async Function GetItem(ID As Guid) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
         Dim LKProxy As New ExamBoardCentreProxy
         Dim sRC = Await LKProxy.ExamBoardCentreLookupItemAsync(ID, False)

@@ -291,8 +291,8 @@ Public Class LKFacultyViewModel
 
 #Region " Methods "
 
-  Public Async Function GetItem(ID As System.Guid) As Task(Of Core.ServerReplyContext)
-    Dim rc As Core.ServerReplyContext
+  Public Async Function GetItem(ID As System.Guid) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
+    Dim rc As Tortenix.Xperios.Core.ServerReplyContext
     Dim da As New DataProxy.FacultyProxy
     Dim serverRet = Await da.FacultyLookupItemAsync(ID, False)
     ' On failure the current model is kept and the server's reply is passed back. On success the
@@ -304,7 +304,7 @@ Public Class LKFacultyViewModel
       Me.LKFacultyModel = serverRet.Model
     End If
 
-    rc = New Core.ServerReplyContext
+    rc = New Tortenix.Xperios.Core.ServerReplyContext
     Return rc
 
   End Function

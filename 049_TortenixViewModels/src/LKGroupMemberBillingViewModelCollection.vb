@@ -72,7 +72,7 @@ Public Class LKGroupMemberBillingViewModelCollection
         Me.vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault.LookupChanged("")
     End Sub
 
-    Public Async Overrides Function LoadLookupItemsAsync(Optional ByVal Predicate As String = "", Optional ByVal UseMaster As Boolean = False) As System.Threading.Tasks.Task(Of Tortenix.Core.ServerReplyContext)
+    Public Async Overrides Function LoadLookupItemsAsync(Optional ByVal Predicate As String = "", Optional ByVal UseMaster As Boolean = False) As System.Threading.Tasks.Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Dim proxy As New Tortenix.DataProxy.GroupMemberBillingProxy
         Dim ServerReply As ServerLKModelListReplyContext(Of LKGroupMemberBillingModel) = Await proxy.GroupMemberBillingLookupAsync(Predicate, UseMaster)
         If Not ServerReply.Success Then

@@ -947,7 +947,7 @@ Public Class LKGroupViewModel
 	''' any, is kept and the server's failure reply is passed back. If a successful reply
 	''' carries no model, every property falls back to its placeholder value.
 	''' </summary>
-	Public Async Function GetItem(ID As Guid) As Task(Of Tortenix.Core.ServerReplyContext)
+	Public Async Function GetItem(ID As Guid) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 		Dim prox As New GroupProxy
 		' The lookup result is held only long enough to check Success and take its Model.
 		Dim ret As ServerLKModelReplyContext(Of LKGroupModel) = Await prox.GroupLookupItemAsync(ID, False)

@@ -90,7 +90,7 @@ Public Class LKHireAssignmentViewModelCollection
     End Function
 
 
-    Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of Tortenix.Core.ServerReplyContext)
+    Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Dim m_bllProxy As New Tortenix.DataProxy.HireAssignmentProxy
         Dim m_repCONCmessage = Await m_bllProxy.HireAssignmentLookupAsync(Predicate, UseMaster)
         If m_repCONCmessage.Success = False Then
@@ -110,7 +110,7 @@ Public Class LKHireAssignmentViewModelCollection
         End If
         Return m_repCONCmessage
     End Function
-    Public Overrides Async Function InitialLoadLookupItemsAsync() As Task(Of Tortenix.Core.ServerReplyContext)
-        Return Await Task.FromResult(New Tortenix.Core.ServerReplyContext())
+    Public Overrides Async Function InitialLoadLookupItemsAsync() As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
+        Return Await Task.FromResult(New Tortenix.Xperios.Core.ServerReplyContext())
     End Function
 End Class

@@ -1097,7 +1097,7 @@ Public Class LKHireViewModel
     ''' Loads one hire record by identifier through the hire proxy and makes it the source for
     ''' all properties of this view model.
     ''' </summary>
-    Public Async Function GetItem(ID As Guid) As Task(Of Core.ServerReplyContext)
+    Public Async Function GetItem(ID As Guid) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Dim hireProxy As New DataProxy.HireProxy
         Dim reply = Await hireProxy.HireLookupItemAsync(ID, False)
         ' On failure the current LKHireModel is left as it was. The screen keeps showing the
@@ -1110,7 +1110,7 @@ Public Class LKHireViewModel
         LKHireModel = reply.Model
         ' A new ServerReplyContext signals success. Failures return the proxy's own reply
         ' converted, so the caller can inspect what went wrong.
-        Return New Core.ServerReplyContext
+        Return New Tortenix.Xperios.Core.ServerReplyContext
     End Function
 #End Region
 End Class

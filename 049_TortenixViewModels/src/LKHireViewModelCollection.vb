@@ -1,7 +1,7 @@
 Public Class LKHireViewModelCollection
     Inherits LKBaseViewModelCollection
 
-    Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of Tortenix.Core.ServerReplyContext)
+    Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Dim vPrx As Tortenix.DataProxy.HireProxy
         Dim vRep As Tortenix.Models.ServerLKModelListReplyContext(Of Tortenix.Models.LKHireModel)
         Dim x As Tortenix.Models.LKHireModel
@@ -31,8 +31,8 @@ Public Class LKHireViewModelCollection
     End Function
 
 
-    Public Overrides Async Function InitialLoadLookupItemsAsync() As Task(Of Core.ServerReplyContext)
-        Return Await Task.FromResult(New Core.ServerReplyContext)
+    Public Overrides Async Function InitialLoadLookupItemsAsync() As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
+        Return Await Task.FromResult(New Tortenix.Xperios.Core.ServerReplyContext)
     End Function
 
     Private m_vmLK As ObjectModel.ObservableCollection(Of LKHireViewModel)

@@ -123,13 +123,13 @@ Public Class LKIssueClassificationViewModel
     End Property
 
 
-    Public Async Function GetItem(ID As System.Guid) As Task(Of Tortenix.Core.ServerReplyContext)
+    Public Async Function GetItem(ID As System.Guid) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Dim proxy As New Tortenix.DataProxy.IssueClassificationProxy
         ' On failure the current model is kept and the failure reply is returned. On success a new
         ' ServerReplyContext is returned, not the server reply.
         Dim reply = Await proxy.IssueClassificationLookupItemAsync(ID, False)
         If Not reply.Success Then Return reply.ToServerReplyContext
         LKIssueClassificationModel = reply.Model
-        Return New Tortenix.Core.ServerReplyContext
+        Return New Tortenix.Xperios.Core.ServerReplyContext
     End Function
 End Class

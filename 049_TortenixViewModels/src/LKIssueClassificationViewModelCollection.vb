@@ -81,7 +81,7 @@ Public Class LKIssueClassificationViewModelCollection
         vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault.LookupChanged("")
     End Sub
 
-    Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of Tortenix.Core.ServerReplyContext)
+    Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Dim proxy As New Tortenix.DataProxy.IssueClassificationProxy
         Dim reply = Await proxy.IssueClassificationLookupAsync(Predicate, UseMaster)
         If reply.Success Then

@@ -270,11 +270,11 @@ Public Class LKIssueEventViewModel
     ''' On failure the current model is kept and the server reply is passed back. On success the
     ''' model is replaced and a fresh default reply is returned, not the proxy reply.
     ''' </summary>
-    Public Async Function GetItem(ID As Guid) As Task(Of Core.ServerReplyContext)
+    Public Async Function GetItem(ID As Guid) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Dim ep As New DataProxy.IssueEventProxy
         Dim mr = Await ep.IssueEventLookupItemAsync(ID, False)
         If Not mr.Success Then Return mr.ToServerReplyContext
         LKIssueEventModel = mr.Model
-        Return New Core.ServerReplyContext
+        Return New Tortenix.Xperios.Core.ServerReplyContext
     End Function
 End Class

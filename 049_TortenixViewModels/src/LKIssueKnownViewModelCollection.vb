@@ -68,7 +68,7 @@ Public Class LKIssueKnownViewModelCollection
     Public Overrides Sub RefreshModifiedItem(ID As System.Guid)
         vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault.LookupChanged("")
     End Sub
-    Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of Core.ServerReplyContext)
+    Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Dim mr_prx As DataProxy.IssueKnownProxy = New DataProxy.IssueKnownProxy
         Dim mr = Await mr_prx.IssueKnownLookupAsync(Predicate, UseMaster)
         If Not mr.Success Then

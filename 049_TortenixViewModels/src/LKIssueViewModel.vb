@@ -1055,7 +1055,7 @@ Public Class LKIssueViewModel
 
 #Region "Methods that CAN be run on View Model"
 
-    Public Async Function GetItem(ID As Guid) As Task(Of Core.ServerReplyContext)
+    Public Async Function GetItem(ID As Guid) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         '//Load Item Data
         Dim dp As New DataProxy.IssueProxy
         ' The parameter ID shadows the ID property, so the lookup uses the Guid passed in, not the
@@ -1070,7 +1070,7 @@ Public Class LKIssueViewModel
 
         ' A fresh reply context is returned on success; the failure path instead returns the
         ' server's own reply converted by ToServerReplyContext.
-        Return New Core.ServerReplyContext
+        Return New Tortenix.Xperios.Core.ServerReplyContext
 
     End Function
 

@@ -128,7 +128,7 @@ Public Class LKLocalAuthorityViewModelCollection
     ''' Retrieves a list of lookups of the created type and populates the list
     ''' </summary>
     ''' <remarks></remarks>
-    Public Overrides Async Function LoadLookupItemsAsync(Optional ByVal Predicate As String = "", Optional ByVal UseMaster As Boolean = False) As Task(Of Tortenix.Core.ServerReplyContext)
+    Public Overrides Async Function LoadLookupItemsAsync(Optional ByVal Predicate As String = "", Optional ByVal UseMaster As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Dim Proxy As New LocalAuthorityProxy
 
         Dim Reply = Await Proxy.LocalAuthorityLookupAsync(Predicate, UseMaster)

@@ -50,7 +50,7 @@ Public Class LKVisionObservationCategoryResponseViewModelCollection
         vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault.LookupChanged("")
     End Sub
 
-    Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of Tortenix.Core.ServerReplyContext)
+    Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
         Dim px As New Tortenix.DataProxy.VisionObservationCategoryResponseProxy
         Dim bizR As Tortenix.Models.ServerLKModelListReplyContext(Of Tortenix.Models.LKVisionObservationCategoryResponseModel) = Await px.VisionObservationCategoryResponseLookupAsync(Predicate, UseMaster)

@@ -260,7 +260,7 @@ Public Class LKPackageViewModel
     ''' and the service's reply is passed back. On success the model is replaced and a new default
     ''' reply is returned.
     ''' </summary>
-    Public Async Function GetItem(ID As Guid) As Task(Of Tortenix.Core.ServerReplyContext)
+    Public Async Function GetItem(ID As Guid) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Dim _package As PackageProxy = New PackageProxy()
         Dim __result As ServerLKModelReplyContext(Of LKPackageModel) = Await _package.PackageLookupItemAsync(ID, False)
         ' Return before assigning so a failed call never overwrites a loaded model.
@@ -268,7 +268,7 @@ Public Class LKPackageViewModel
             Return __result.ToServerReplyContext()
         End If
         Me.LKPackageModel = __result.Model
-        Return New Tortenix.Core.ServerReplyContext()
+        Return New Tortenix.Xperios.Core.ServerReplyContext()
     End Function
 
 End Class

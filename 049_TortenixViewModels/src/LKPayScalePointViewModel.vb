@@ -646,7 +646,7 @@ Public Class LKPayScalePointViewModel
 	''' Overloads hides any base GetItem with the same signature without overriding it. The ID
 	''' parameter shadows the ID property inside this function.
 	''' </summary>
-	Public Overloads Async Function GetItem(ByVal ID As Guid) As Task(Of Tortenix.Core.ServerReplyContext)
+	Public Overloads Async Function GetItem(ByVal ID As Guid) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 		' A new proxy is created for each call, so no connection state carries over between
 		' lookups.
 		Dim proxy As New PayScalePointProxy()
@@ -663,7 +663,7 @@ Public Class LKPayScalePointViewModel
 		LKPayScalePointModel = replyContext.Model
 		' On success a fresh reply context is returned, not the one from the proxy. Callers see
 		' only what the context's own construction gives it.
-		Return New Tortenix.Core.ServerReplyContext
+		Return New Tortenix.Xperios.Core.ServerReplyContext
 	End Function
 
 End Class

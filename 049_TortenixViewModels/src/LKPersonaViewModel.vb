@@ -87,7 +87,7 @@ Public Class LKPersonaViewModelCollection
         LKM.LookupChanged("")
     End Sub
 
-    Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of Core.ServerReplyContext)
+    Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Dim dp As New DataProxy.PersonaProxy
         Dim em As ServerLKModelListReplyContext(Of LKPersonaModel) = Await dp.PersonaLookupAsync(Predicate, UseMaster)
         ' A failed load still leaves an empty list rather than Nothing, so the Count check below
@@ -252,7 +252,7 @@ Public Class LKPersonaViewModel
         End Get
     End Property
 #Region "Comms"
-    Public Async Function GetItem(ID As Guid) As Task(Of Tortenix.Core.ServerReplyContext)
+    Public Async Function GetItem(ID As Guid) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Dim dp As New DataProxy.PersonaProxy
         Dim sR As ServerLKModelReplyContext(Of LKPersonaModel) = Await dp.PersonaLookupItemAsync(ID, False)
         ' On failure the current model is kept and the server's reply is passed back. On success a

@@ -67,7 +67,7 @@ Public Class LKProductLicenceViewModelCollection
         LKM.LookupChanged("")
     End Sub
 
-    Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of Core.ServerReplyContext)
+    Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Dim dp As New DataProxy.ProductLicenceProxy
         Dim em As ServerLKModelListReplyContext(Of LKProductLicenceModel) = Await dp.ProductLicenceLookupAsync(Predicate, UseMaster)
         ' A failed load leaves an empty list, not Nothing, and the failed reply is returned to the

@@ -308,7 +308,7 @@ Public Class LKQnADocumentViewModel
     ''' Loads one item by ID and replaces the wrapped model. On failure the current model is kept
     ''' and the server's failure reply is returned.
     ''' </summary>
-    Public Async Function GetItem(ID As Guid) As Task(Of Core.ServerReplyContext)
+    Public Async Function GetItem(ID As Guid) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Dim Proxy As New DataProxy.QnADocumentProxy
         Dim R As Models.ServerLKModelReplyContext(Of Models.LKQnADocumentModel) = Await Proxy.QnADocumentLookupItemAsync(ID, False)
         If Not R.Success Then Return R.ToServerReplyContext
@@ -317,7 +317,7 @@ Public Class LKQnADocumentViewModel
 
         ' On success a new default reply is returned, not R, so nothing from the server reply is
         ' passed on.
-        Return New Core.ServerReplyContext
+        Return New Tortenix.Xperios.Core.ServerReplyContext
     End Function
 
 End Class

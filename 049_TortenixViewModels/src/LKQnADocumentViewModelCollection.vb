@@ -73,7 +73,7 @@ Public Class LKQnADocumentViewModelCollection
     ' Set the values.                                 '
     ' =============================================== '
     <DebuggerStepThrough()>
-    Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of Tortenix.Core.ServerReplyContext)
+    Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Dim Proxy As New QnADocumentProxy
 
         Dim Reply As ServerLKModelListReplyContext(Of LKQnADocumentModel) = Await Proxy.QnADocumentLookupAsync(Predicate, UseMaster)

@@ -679,7 +679,7 @@ Public Class LKRepairerViewModel
     ''' Loads one repairer by ID and makes it the current model. Callers must check the returned
     ''' context; nothing is thrown on a server failure here.
     ''' </summary>
-    Async Function GetItem(ByVal ID As Guid) As System.Threading.Tasks.Task(Of Core.ServerReplyContext)
+    Async Function GetItem(ByVal ID As Guid) As System.Threading.Tasks.Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
         'create a new data proxy
         Dim _dp As New DataProxy.RepairerProxy
@@ -699,7 +699,7 @@ Public Class LKRepairerViewModel
         LKRepairerModel = _res.Model
         ' A new ServerReplyContext signals success; it carries nothing from the server reply,
         ' so callers read the loaded values through this view model's properties.
-        Return New Core.ServerReplyContext()
+        Return New Tortenix.Xperios.Core.ServerReplyContext()
     End Function
 
 #End Region

@@ -240,7 +240,7 @@ Public Class LKResourceCategoryViewModel
     ''' Reloads this item's model by ID. On failure the current model is kept and the server reply
     ''' is returned. On success the model is replaced and a new, empty reply context is returned.
     ''' </summary>
-    Public Overloads Async Function GetItem(ID As Guid) As Task(Of Core.ServerReplyContext)
+    Public Overloads Async Function GetItem(ID As Guid) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
         'Get from server
 
@@ -253,7 +253,7 @@ Public Class LKResourceCategoryViewModel
             Me.LKResourceCategoryModel = srrc.Model
         End If
 
-        Return New Core.ServerReplyContext
+        Return New Tortenix.Xperios.Core.ServerReplyContext
 
     End Function
 

@@ -95,7 +95,7 @@ Public Class LKResourceCategoryViewModelCollection
         LK.LookupChanged()
     End Sub
 
-    Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of Core.ServerReplyContext)
+    Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
         Dim DC As New ResourceCategoryProxy
         Dim lmrc = Await DC.ResourceCategoryLookupAsync(Predicate, UseMaster)

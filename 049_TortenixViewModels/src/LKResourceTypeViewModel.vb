@@ -180,7 +180,7 @@ Public Class LKResourceTypeViewModel
     ''' converted to a ServerReplyContext. On success the model is replaced and a new, empty
     ''' ServerReplyContext is returned.
     ''' </summary>
-    Public Overloads Async Function GetItem(ID As Guid) As Task(Of Core.ServerReplyContext)
+    Public Overloads Async Function GetItem(ID As Guid) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
         Dim oProxy As New DataProxy.ResourceTypeProxy
         Dim oResult = Await oProxy.ResourceTypeLookupItemAsync(ID, False)
@@ -188,7 +188,7 @@ Public Class LKResourceTypeViewModel
             Return oResult.ToServerReplyContext
         Else
             Me.LKResourceTypeModel = oResult.Model
-            Return New Core.ServerReplyContext
+            Return New Tortenix.Xperios.Core.ServerReplyContext
         End If
 
     End Function

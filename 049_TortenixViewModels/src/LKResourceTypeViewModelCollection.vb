@@ -77,7 +77,7 @@ Public Class LKResourceTypeViewModelCollection
         vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault.LookupChanged("")
     End Sub
 
-    Public Overrides Async Function LoadLookupItemsAsync(Optional ByVal Predicate As String = "", Optional ByVal UseMaster As Boolean = False) As Task(Of Core.ServerReplyContext)
+    Public Overrides Async Function LoadLookupItemsAsync(Optional ByVal Predicate As String = "", Optional ByVal UseMaster As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
         Dim oProxy As New DataProxy.ResourceTypeProxy
         Dim oResult = Await oProxy.ResourceTypeLookupAsync(Predicate, UseMaster)

@@ -591,7 +591,7 @@ Public Class LKResourceViewModelCollection
     ''' collection rather than Nothing, so reading vmFilteredLK does not start another request
     ''' for the same filter.
     ''' </summary>
-    Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of Tortenix.Core.ServerReplyContext)
+    Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
         Dim mDP As New Tortenix.DataProxy.ResourceProxy
         Dim mListReply As Tortenix.Models.ServerLKModelListReplyContext(Of Tortenix.Models.LKResourceModel) =
@@ -623,8 +623,8 @@ Public Class LKResourceViewModelCollection
     ''' No items load up front; this returns an empty reply, and the list fills only once a
     ''' filter or search text is given.
     ''' </summary>
-    Public Overrides Async Function InitialLoadLookupItemsAsync() As Task(Of Tortenix.Core.ServerReplyContext)
-        Return Await Task.FromResult(New Tortenix.Core.ServerReplyContext)
+    Public Overrides Async Function InitialLoadLookupItemsAsync() As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
+        Return Await Task.FromResult(New Tortenix.Xperios.Core.ServerReplyContext)
 
     End Function
 End Class

@@ -148,7 +148,7 @@ Public Class LKSchoolTypeViewModel
     ''' Replaces the wrapped model with the server copy; on failure the model stays unchanged and
     ''' the failed reply is returned.
     ''' </summary>
-    Public Async Function GetItem(ID As Guid) As Task(Of Core.ServerReplyContext)
+    Public Async Function GetItem(ID As Guid) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Dim L As New SchoolTypeProxy
         Dim Reply As ServerLKModelReplyContext(Of LKSchoolTypeModel) = Await L.SchoolTypeLookupItemAsync(ID, False)
         If Not Reply.Success Then Return Reply.ToServerReplyContext
@@ -156,6 +156,6 @@ Public Class LKSchoolTypeViewModel
         LKSchoolTypeModel = Reply.Model
 
         ' On success a new ServerReplyContext is returned in place of the server reply.
-        Return New Core.ServerReplyContext
+        Return New Tortenix.Xperios.Core.ServerReplyContext
     End Function
 End Class

@@ -82,7 +82,7 @@ Public Class LKSchoolTypeViewModelCollection
         vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault.LookupChanged("")
     End Sub
 
-    Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of Core.ServerReplyContext)
+    Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Dim L As New SchoolTypeProxy
 
         Dim Reply As ServerLKModelListReplyContext(Of LKSchoolTypeModel) = Await L.SchoolTypeLookupAsync(Predicate, UseMaster)

@@ -2378,7 +2378,7 @@ Public Class LKServiceTypeViewModel
     ''' loaded record's ID. A new proxy is created on every call. Any exception from the lookup is
     ''' not caught here and comes out of the awaited task.
     ''' </summary>
-    Public Async Function GetItem(ID As Guid) As Task(Of Core.ServerReplyContext)
+    Public Async Function GetItem(ID As Guid) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
         Dim ServiceTypeProx As New ServiceTypeProxy
         Dim LookupResult = Await ServiceTypeProx.ServiceTypeLookupItemAsync(ID, False)
@@ -2397,7 +2397,7 @@ Public Class LKServiceTypeViewModel
         ' Success is reported as a newly constructed reply with its default state, not as the
         ' lookup's reply. Callers that need details from the server reply only get them on the
         ' failure path.
-        Return New Core.ServerReplyContext
+        Return New Tortenix.Xperios.Core.ServerReplyContext
 
     End Function
 

@@ -81,7 +81,7 @@ Public Class LKSubjectViewModelCollection
         Dim item = vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault
         item.LookupChanged("")
     End Sub
-    Public Overloads Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of Core.ServerReplyContext)
+    Public Overloads Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Dim prox As New SubjectProxy
         Dim res = Await prox.SubjectLookupAsync(Predicate, UseMaster)
         ' A failed load still replaces vmLK with an empty collection, so earlier entries are
@@ -289,7 +289,7 @@ Public Class LKSubjectViewModel
             Return disp
         End Get
     End Property
-    Public Async Function GetItem(ID As Guid) As Task(Of Core.ServerReplyContext)
+    Public Async Function GetItem(ID As Guid) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Dim prox As New SubjectProxy
         Dim res = Await prox.SubjectLookupItemAsync(ID, False)
         ' On failure LKSubjectModel keeps its previous value. On success an empty reply is
@@ -298,6 +298,6 @@ Public Class LKSubjectViewModel
             Return res.ToServerReplyContext
         End If
         LKSubjectModel = res.Model
-        Return New Core.ServerReplyContext
+        Return New Tortenix.Xperios.Core.ServerReplyContext
     End Function
 End Class

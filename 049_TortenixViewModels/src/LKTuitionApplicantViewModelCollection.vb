@@ -83,7 +83,7 @@ Public Class LKTuitionApplicantViewModelCollection
         ' Clearing vmLK makes the next read of vmFilteredLK query the server with the new filter.
         vmLK = Nothing
     End Sub
-    Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of Tortenix.Core.ServerReplyContext)
+    Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Dim vLookUpProxy As New Tortenix.DataProxy.TuitionApplicantProxy
         Dim vsret As Models.ServerLKModelListReplyContext(Of LKTuitionApplicantModel) = Await vLookUpProxy.TuitionApplicantLookupAsync(Predicate, UseMaster)
         If vsret.Success = False Then
@@ -103,8 +103,8 @@ Public Class LKTuitionApplicantViewModelCollection
         If vmLK.Count > 0 Then SetSelected(-1)
         Return vsret
     End Function
-    Public Overrides Async Function InitialLoadLookupItemsAsync() As Task(Of Tortenix.Core.ServerReplyContext)
-        Return Await Task.FromResult(New Tortenix.Core.ServerReplyContext)
+    Public Overrides Async Function InitialLoadLookupItemsAsync() As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
+        Return Await Task.FromResult(New Tortenix.Xperios.Core.ServerReplyContext)
     End Function
 
 End Class

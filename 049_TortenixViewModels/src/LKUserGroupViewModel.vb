@@ -91,7 +91,7 @@ Public Class LKUserGroupViewModelCollection
         vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault.LookupChanged("")
     End Sub
 
-    Public Overrides Async Function LoadLookupItemsAsync(Optional ByVal Predicate As String = "", Optional ByVal UseMaster As Boolean = False) As Task(Of Core.ServerReplyContext)
+    Public Overrides Async Function LoadLookupItemsAsync(Optional ByVal Predicate As String = "", Optional ByVal UseMaster As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
         Dim proxy As New DataProxy.UserGroupProxy
 
@@ -292,7 +292,7 @@ Public Class LKUserGroupViewModel
 
     Public Property IsSelected As Boolean
 
-    Public Async Function GetItem(ID As Guid) As Task(Of Core.ServerReplyContext)
+    Public Async Function GetItem(ID As Guid) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
         Dim proxy As New DataProxy.UserGroupProxy
 
@@ -304,7 +304,7 @@ Public Class LKUserGroupViewModel
         LKUserGroupModel = ServerReply.Model
 
         ' Success returns a new context rather than the server reply.
-        Return New Core.ServerReplyContext
+        Return New Tortenix.Xperios.Core.ServerReplyContext
 
     End Function
 

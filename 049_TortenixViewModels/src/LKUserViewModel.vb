@@ -91,7 +91,7 @@ Public Class LKUserViewModelCollection
     ''' Predicate and UseMaster are passed unchanged to the user lookup. The server reply is
     ''' returned whether or not it succeeded, so the caller decides how to report a failure.
     ''' </summary>
-    Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of Tortenix.Core.ServerReplyContext)
+    Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Dim uProxy As New DataProxy.UserProxy()
 
         Dim sqR = Await uProxy.UserLookupAsync(Predicate, UseMaster)

@@ -780,7 +780,7 @@ Public Class LKVisionObservationQuestionViewModel
 	''' Loads the question by id and replaces the model only on success. Inside this method, ID
 	''' means the parameter, not the view model's own ID property, which it shadows.
 	''' </summary>
-	Public Async Function GetItem(ID As Guid) As Task(Of Core.ServerReplyContext)
+	Public Async Function GetItem(ID As Guid) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 		Dim mctVisionObservationQuestion As New VisionObservationQuestionProxy
 		' No Try block surrounds this call, so an exception from the proxy or the await
 		' reaches the caller and leaves the current model unchanged.
@@ -793,7 +793,7 @@ Public Class LKVisionObservationQuestionViewModel
 		Me.LKVisionObservationQuestionModel = srvReply.Model
 		' On success the proxy reply is not passed back. The caller gets a freshly constructed
 		' context instead.
-		Return New Core.ServerReplyContext
+		Return New Tortenix.Xperios.Core.ServerReplyContext
 	End Function
 
 #End Region

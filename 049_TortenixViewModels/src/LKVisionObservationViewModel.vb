@@ -75,7 +75,7 @@ Public Class LKVisionObservationViewModelCollection
 
 
 
-  Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of Core.ServerReplyContext)
+  Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
     Dim proxy As New VisionObservationProxy
     Dim SRC = Await proxy.VisionObservationLookupAsync(Predicate, UseMaster)
 
@@ -210,7 +210,7 @@ Public Class LKVisionObservationViewModel
   End Property
 
 
-  Public Async Function GetItem(ID As Guid) As Task(Of Core.ServerReplyContext)
+  Public Async Function GetItem(ID As Guid) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
     Dim Proxy As New VisionObservationProxy
     Dim SRC = Await Proxy.VisionObservationLookupItemAsync(ID, False)
     ' On failure the current model is kept. On success a new ServerReplyContext is returned

@@ -59,7 +59,7 @@ Public Class LKVisionWorkflowItemViewModelCollection
         LK.LookupChanged()
     End Sub
 
-    Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of Core.ServerReplyContext)
+    Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Dim lFac As New DataProxy.VisionWorkflowItemProxy
         Dim lResult As ServerLKModelListReplyContext(Of Models.LKVisionWorkflowItemModel)
 

@@ -227,7 +227,7 @@ Public Class LKWardViewModel
     ''' On failure LKWardModel is left unchanged and the server reply is converted and returned.
     ''' On success a fresh, empty context is returned.
     ''' </summary>
-    Public Async Function GetItem(ID As System.Guid) As Task(Of Core.ServerReplyContext)
+    Public Async Function GetItem(ID As System.Guid) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
         Dim proxy As New Tortenix.DataProxy.WardProxy
 
@@ -239,7 +239,7 @@ Public Class LKWardViewModel
 
         LKWardModel = reply.Model
 
-        Return New Core.ServerReplyContext
+        Return New Tortenix.Xperios.Core.ServerReplyContext
     End Function
 
 End Class

@@ -85,7 +85,7 @@ Public Class LKWardViewModelCollection
         ' ID must exist in vmLK, because FirstOrDefault gives Nothing when no ward matches.
         vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault.LookupChanged("")
     End Sub
-    Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of Core.ServerReplyContext)
+    Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
         Dim proxy As New Tortenix.DataProxy.WardProxy
 

@@ -288,7 +288,7 @@ End Property
 #End Region ' / Design Mode
 
 #Region " CRUD "
-Public Overrides Async Function GetItem(ID As System.Guid,Optional IncludeDependantsMask As Integer = Nothing) As Task(Of Core.ServerReplyContext)
+Public Overrides Async Function GetItem(ID As System.Guid,Optional IncludeDependantsMask As Integer = Nothing) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
   ' Me.ID is set first because the overload below reads it.
   Me.ID = ID
   Return Await GetItem(IncludeDependantsMask)
@@ -299,10 +299,10 @@ End Function
 ''' </summary>
 ''' <param name="IncludeDependantsMask">Mask to determine which child and supporting tables to load</param>
 ''' <returns>ServerReplyContext that has been inititalized for server to client communication.</returns>
-Public Overrides Async Function GetItem(Optional IncludeDependantsMask As Integer = Nothing) As Task(Of Core.ServerReplyContext)
+Public Overrides Async Function GetItem(Optional IncludeDependantsMask As Integer = Nothing) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
   Me.IncludeDependantsMask = IncludeDependantsMask
   ' When no update is required, nothing is fetched and an empty reply is returned.
-  If Not UpdateRequired() Then Return New Core.ServerReplyContext()
+  If Not UpdateRequired() Then Return New Tortenix.Xperios.Core.ServerReplyContext()
 
   With Me
     .LookupsLoaded = Await LoadLookups()
@@ -318,7 +318,7 @@ Public Overrides Async Function GetItem(Optional IncludeDependantsMask As Intege
       If ctx.Model Is Nothing Then
         ctx.ResultInformation = ""
         ctx.Success = False
-        ctx.ErrorContext = New Core.ErrorContext(String.Format("LeaveReason with ID {0} not found",Me.ID),"","")
+        ctx.ErrorContext = New Tortenix.Xperios.Core.ErrorContext(String.Format("LeaveReason with ID {0} not found",Me.ID),"","")
         Return ctx.ToServerReplyContext
       End If
       ' Order matters here. The model is set before the linked tables and AfterGetItem use it. The
@@ -340,7 +340,7 @@ End Function
 ''' <summary>
 ''' Gets the LookupItem for the LKViewModel 
 ''' </summary>
-Public Overrides Async Function GetLookupItem() As Task(Of Core.ServerReplyContext)
+Public Overrides Async Function GetLookupItem() As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
   ' The lookup is fetched only when none is set; otherwise an empty reply is returned. The first
   ' item of the returned list becomes the lookup row.
@@ -355,15 +355,15 @@ Public Overrides Async Function GetLookupItem() As Task(Of Core.ServerReplyConte
     End Using
   End If
 
-  Return New Core.ServerReplyContext()
+  Return New Tortenix.Xperios.Core.ServerReplyContext()
 End Function
 
 ''' <summary>
 ''' This function will save (add, update or delete) the ItemModel to the server.
 ''' </summary>
 ''' <returns>ServerReplyContext with Success = True, if no errors occured.</returns>
-Public Overrides Async Function Save() As Task(Of Core.ServerReplyContext)
-  Dim ServerReplyContext As Core.ServerReplyContext = OKToSave()
+Public Overrides Async Function Save() As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
+  Dim ServerReplyContext As Tortenix.Xperios.Core.ServerReplyContext = OKToSave()
   ' Returning here happens before StartScreenUpdate, so no EndScreenUpdate is owed.
   If Not ServerReplyContext.Success Then Return ServerReplyContext
 

@@ -391,13 +391,13 @@ Public Class MarketingListItemViewModel
 	''' <summary>
 	''' Get a single row from the DB
 	''' </summary>
-	Public Overrides Async Function GetItem(Optional IncludeDependantsMask As Integer = 0) As Task(Of Core.ServerReplyContext)
+	Public Overrides Async Function GetItem(Optional IncludeDependantsMask As Integer = 0) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
 		Me.IncludeDependantsMask = IncludeDependantsMask
 		' When no refresh is needed, this returns a new reply context without contacting the
 		' server, and ItemModel and Modified are left as they are.
 		If Not UpdateRequired() Then
-			Return New Core.ServerReplyContext()
+			Return New Tortenix.Xperios.Core.ServerReplyContext()
 		End If
 
 		' Lookups are loaded only for a standalone item. With a parent collection,
@@ -416,7 +416,7 @@ Public Class MarketingListItemViewModel
 				'Model not found!
 				Reply.ResultInformation = ""
 				Reply.Success = False
-				Reply.ErrorContext = New Core.ErrorContext($"MarketingListItem with ID {ID} not found", "", "")
+				Reply.ErrorContext = New Tortenix.Xperios.Core.ErrorContext($"MarketingListItem with ID {ID} not found", "", "")
 				Return Reply.ToServerReplyContext()
 			Else
 				'Model returned ok
@@ -438,9 +438,9 @@ Public Class MarketingListItemViewModel
 
 	End Function
 
-	Public Overrides Async Function Save() As Task(Of Core.ServerReplyContext)
+	Public Overrides Async Function Save() As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 		'Save the item (and linked tables).
-		Dim ServerContext As Core.ServerReplyContext = OKToSave()
+		Dim ServerContext As Tortenix.Xperios.Core.ServerReplyContext = OKToSave()
 		If Not ServerContext.Success Then Return ServerContext
 
 		ServerContext = Await BeforeUpdateUserCode()

@@ -90,7 +90,7 @@ Public Class MarketingListItemViewModelCollection
 		End Get
 	End Property
 
-	Public Async Function GetItem(ID As Guid) As Task(Of Core.ServerReplyContext)
+	Public Async Function GetItem(ID As Guid) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 		Dim proxy As New MarketingListItemProxy
 		Dim ServerReply = Await proxy.GetMarketingListItemAsync(ID, False)
 		If ServerReply.Success Then

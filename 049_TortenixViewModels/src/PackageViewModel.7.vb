@@ -11,7 +11,7 @@ Partial Public Class PackageViewModel
     ''' <summary>
     ''' ID is stored first because the overload loads by Me.ID.
     ''' </summary>
-    Public Overrides Async Function GetItem(ID As Guid, Optional IncludeDependantsMask As Integer = 0) As Task(Of Core.ServerReplyContext)
+    Public Overrides Async Function GetItem(ID As Guid, Optional IncludeDependantsMask As Integer = 0) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Me.ID = ID
         Return Await GetItem(IncludeDependantsMask)
     End Function
@@ -20,7 +20,7 @@ Partial Public Class PackageViewModel
         Me.IncludeDependantsMask = IncludeDependantsMask
 
         If Not UpdateRequired() Then
-            Return New Core.ServerReplyContext
+            Return New Tortenix.Xperios.Core.ServerReplyContext
         End If
 
         If Me.ParentCollection Is Nothing Then

@@ -1275,7 +1275,7 @@ Partial Public Class PayScalePointViewModel
     Return Await Me.GetItem(IncludeDependantsMask)
   End Function
   Public Overrides Async Function GetItem(Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
-    Dim Reply As Tortenix.Core.ServerModelReplyContext(Of Tortenix.Models.PayScalePointModel)
+    Dim Reply As Tortenix.Xperios.Core.ServerModelReplyContext(Of Tortenix.Models.PayScalePointModel)
     Me.IncludeDependantsMask = IncludeDependantsMask
     ' When no update is required, the method returns a new reply without contacting the server and
     ' leaves ItemModel and the lookups untouched.
@@ -1298,7 +1298,7 @@ Partial Public Class PayScalePointViewModel
       If Reply.Model Is Nothing Then
         Reply.ResultInformation = ""
         Reply.Success = False
-        Reply.ErrorContext = New Tortenix.Core.ErrorContext(String.Format("PayScalePoint with ID {0} not found", Me.ID))
+        Reply.ErrorContext = New Tortenix.Xperios.Core.ErrorContext(String.Format("PayScalePoint with ID {0} not found", Me.ID))
         Return Reply.ToServerReplyContext
       Else
         Me.ItemModel = Reply.Model

@@ -10,12 +10,7 @@ Public Class ProspectusItemViewModelCollection
 
 #Region "Constructor"
 
-    Public Sub New()
-    End Sub
 
-    Public Sub New(ByVal ParentRecordCard As IRecordCardBaseViewModel)
-        Me.ParentRecordCardViewModel = ParentRecordCard
-    End Sub
 
     Public Sub New(ByVal ParentContainerViewModel As IContainerViewModel)
         MyBase.New(ParentContainerViewModel)

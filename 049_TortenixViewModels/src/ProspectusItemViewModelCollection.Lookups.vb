@@ -28,16 +28,6 @@ Partial Public Class ProspectusItemViewModelCollection
         End Set
     End Property
 
-    Public ReadOnly Property AvailableTortenixFormLK As List(Of LKTortenixFormViewModel)
-        Get
-            If Me.IsDependancyViewModel Then
-                Return Me.ParentViewModel.GetValue(Of List(Of LKTortenixFormViewModel))(NameOf(AvailableTortenixFormLK))
-            End If
-            ' Archived forms are left out of the pick-list.
-            Return (From LK In TortenixFormLK
-                    Where Not LK.Archive).ToList
-        End Get
-    End Property
 
     Private m_TeacherLK As List(Of LKTeacherViewModel)
 
@@ -53,16 +43,6 @@ Partial Public Class ProspectusItemViewModelCollection
         End Set
     End Property
 
-    Public ReadOnly Property AvailableTeacherLK As List(Of LKTeacherViewModel)
-        Get
-            If Me.IsDependancyViewModel Then
-                Return Me.ParentViewModel.GetValue(Of List(Of LKTeacherViewModel))(NameOf(AvailableTeacherLK))
-            End If
-            ' Archived teachers are left out of the pick-list.
-            Return (From LK In TeacherLK
-                    Where Not LK.Archive).ToList
-        End Get
-    End Property
 
 #End Region
 

@@ -8,7 +8,7 @@ Partial Public Class ProspectusItemViewModelCollection
 
 #Region "Load Calls"
 
-    Public Async Function GetItem(ByVal ID As Guid) As Task(Of Core.ServerReplyContext)
+    Public Async Function GetItem(ByVal ID As Guid) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
         Dim proxy As ProspectusItemProxy = New ProspectusItemProxy
         Dim reply As ServerModelReplyContext(Of ProspectusItemModel) = Await proxy.GetProspectusItemAsync(ID, False)

@@ -32,7 +32,7 @@ Public Class ProspectusVenueViewModelCollection
     ''' <summary>
     ''' Load the list
     ''' </summary>
-    Private Sub LoadList(ServerReply As Core.ServerModelListReplyContext(Of Models.ProspectusVenueModel))
+    Private Sub LoadList(ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Models.ProspectusVenueModel))
 
         ' On a failed reply the existing items are kept, and no change notification is raised for
         ' them.
@@ -157,7 +157,7 @@ Public Class ProspectusVenueViewModelCollection
     ''' <summary>
     ''' Call the sever to get the list of ProspectusVenueViewModel
     ''' </summary>
-    Public Async Function GetItem(ID As Guid) As Task(Of Core.ServerReplyContext)
+    Public Async Function GetItem(ID As Guid) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
         Dim proxy As New DataProxy.ProspectusVenueProxy
 
@@ -189,7 +189,7 @@ Public Class ProspectusVenueViewModelCollection
     ''' <summary>
     ''' Call the sever to get the list of ProspectusVenueViewModels
     ''' </summary>
-    Public Async Function GetItemsByVenueID(VenueID As Guid) As Task(Of Core.ServerModelListReplyContext(Of Models.ProspectusVenueModel))
+    Public Async Function GetItemsByVenueID(VenueID As Guid) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of Models.ProspectusVenueModel))
         Dim proxy As New DataProxy.ProspectusVenueProxy
 
         Dim ServerReply = Await proxy.GetProspectusVenueByVenueIDAsync(VenueID:=VenueID)
@@ -208,7 +208,7 @@ Public Class ProspectusVenueViewModelCollection
     ''' <summary>
     ''' Call the sever to get the list of ProspectusVenueViewModels
     ''' </summary>
-    Public Async Function GetItemsByProspectus(Prospectus As Guid) As Task(Of Core.ServerModelListReplyContext(Of Models.ProspectusVenueModel))
+    Public Async Function GetItemsByProspectus(Prospectus As Guid) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of Models.ProspectusVenueModel))
         Dim proxy As New DataProxy.ProspectusVenueProxy
 
         Dim ServerReply = Await proxy.GetProspectusVenueByProspectusAsync(Prospectus:=Prospectus)
@@ -226,9 +226,9 @@ Public Class ProspectusVenueViewModelCollection
     ''' <summary>
     ''' Update anything that has been updated
     ''' </summary>
-    Public Async Function UpdateListAsync() As Task(Of Core.ServerReplyContext)
+    Public Async Function UpdateListAsync() As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         ' If nothing is pending, this default reply is returned unchanged.
-        Dim ServerReply As New Core.ServerReplyContext
+        Dim ServerReply As New Tortenix.Xperios.Core.ServerReplyContext
 
         Dim proxy As New DataProxy.ProspectusVenueProxy
 

@@ -1039,7 +1039,7 @@ Partial Public Class PupilExamViewModel
     ''' <param name="ID">ID of record to get.</param>
     ''' <param name="IncludeDependantsMask">Set bits to include dependants.</param>
 
-    Public Overrides Async Function GetItem(ByVal ID As Guid, Optional IncludeDependantsMask As Integer = 0) As Task(Of Core.ServerReplyContext)
+    Public Overrides Async Function GetItem(ByVal ID As Guid, Optional IncludeDependantsMask As Integer = 0) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         ' The base GetItem takes only the mask, so the record key must be on Me.ID before that
         ' call is made.
         Me.ID = ID

@@ -4729,7 +4729,7 @@ Public Class PupilSchoolViewModel
 	''' </summary>
 	''' <returns></returns>
 	''' <remarks></remarks>
-	Public Overrides Async Function GetItem(ID As Guid, Optional IncludeDependantsMask As Integer = 0) As Threading.Tasks.Task(Of Tortenix.Core.ServerReplyContext)
+	Public Overrides Async Function GetItem(ID As Guid, Optional IncludeDependantsMask As Integer = 0) As Threading.Tasks.Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
 		' The ID is stored first, because the parameterless overload reads it.
 		Me.ID = ID
@@ -4816,7 +4816,7 @@ Public Class PupilSchoolViewModel
 	''' </summary>
 	''' <returns></returns>
 	''' <remarks></remarks>
-	Public Overrides Async Function Save() As Task(Of Tortenix.Core.ServerReplyContext)
+	Public Overrides Async Function Save() As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 		' Each step below runs only if every step before it succeeded, and the first failing
 		' reply is returned unchanged.
 		Dim ewm As ServerReplyContext = OKToSave()

@@ -28,7 +28,7 @@ Public Class PupilSchoolViewModelCollection
 #Region "Load List Procedure..."
 
 #Region "LoadList() As Function..."
-  Private Sub LoadList(ServerReply As Core.ServerModelListReplyContext(Of PupilSchoolModel))
+  Private Sub LoadList(ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of PupilSchoolModel))
 
     If ServerReply.Success = True Then
       vmList.Clear()
@@ -121,7 +121,7 @@ Public Class PupilSchoolViewModelCollection
 #Region "Get Procedures..."
 
 #Region "GetItem() As Function..."
-  Public Async Function GetItem(ID As Guid) As Task(Of Core.ServerReplyContext)
+  Public Async Function GetItem(ID As Guid) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
     Dim DP As New DataProxy.PupilSchoolProxy
     Dim ServerReply = Await DP.GetPupilSchoolAsync(ID, False)
@@ -147,7 +147,7 @@ Public Class PupilSchoolViewModelCollection
 #End Region
 
 #Region "GetItemsByPupilID() As Function..."
-  Public Async Function GetItemsByPupilID(PupilID As Guid) As Task(Of Core.ServerModelListReplyContext(Of PupilSchoolModel))
+  Public Async Function GetItemsByPupilID(PupilID As Guid) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of PupilSchoolModel))
 
     Dim DP As New DataProxy.PupilSchoolProxy
     Dim ServerReply = Await DP.GetPupilSchoolByPupilIDAsync(PupilID, False)
@@ -163,7 +163,7 @@ Public Class PupilSchoolViewModelCollection
 #End Region
 
 #Region "GetItemsBySchoolID() As Function..."
-  Public Async Function GetItemsBySchoolID(SchoolID As Guid) As Task(Of Core.ServerModelListReplyContext(Of PupilSchoolModel))
+  Public Async Function GetItemsBySchoolID(SchoolID As Guid) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of PupilSchoolModel))
 
     Dim DP As New DataProxy.PupilSchoolProxy
     Dim ServerReply = Await DP.GetPupilSchoolBySchoolIDAsync(SchoolID, False)
@@ -182,9 +182,9 @@ Public Class PupilSchoolViewModelCollection
 
 #Region "Update List Procedures..."
 
-  Public Async Function UpdateListAsync() As Task(Of Core.ServerReplyContext)
+  Public Async Function UpdateListAsync() As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
     'Create a new reply context to add success to...
-    Dim ServerReply As New Core.ServerReplyContext
+    Dim ServerReply As New Tortenix.Xperios.Core.ServerReplyContext
     Dim DP As New DataProxy.PupilSchoolProxy
 
     'updateables exported from vmList...
@@ -274,7 +274,7 @@ Public Class PupilSchoolViewModelCollection
 
 #End Region
 
-  Public Async Function LoadLookupPupilSchools(PupilID As Guid) As Task(Of Core.ServerReplyContext)
+  Public Async Function LoadLookupPupilSchools(PupilID As Guid) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
     Dim DP As New DataProxy.PupilSchoolProxy
     Dim LookupReply = Await DP.PupilSchoolLookupAsync("PupilID='" & PupilID.ToString & "'", False)
     If LookupReply.Success = True Then

@@ -424,7 +424,7 @@ Partial Public Class PupilViewModel
         Return Nothing
     End Function
 
-    Protected Overrides Function OKToSave() As Core.ServerReplyContext
+    Protected Overrides Function OKToSave() As Tortenix.Xperios.Core.ServerReplyContext
         ' Assigning to the function name sets its return value. Saving is always allowed from
         ' this class.
         OKToSave = New CommandReplyContext(True)

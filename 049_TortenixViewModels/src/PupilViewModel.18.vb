@@ -7,7 +7,7 @@ Imports Tortenix.Models
 Imports Tortenix.Core.Utilities
 
 Partial Public Class PupilViewModel
-    Inherits Tortenix.Core.ViewModels.RecordCardBaseViewModel(Of Tortenix.Models.PupilModel)
+    Inherits Tortenix.Core.ViewModels.RecordCardBaseViewModel(Of Tortenix.Xperios.Models.PupilModel)
     Implements IContactTypeViewModel
 
     Private Enum TabIndexEnum As Integer
@@ -59,7 +59,7 @@ Partial Public Class PupilViewModel
     End Function
 #End Region
 
-    Private Async Function LoadPupilSchools() As Task(Of Core.ServerReplyContext)
+    Private Async Function LoadPupilSchools() As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         ' Unlike consents, schools are reloaded into a new collection on every call.
         Me.PupilSchoolViewModelCollection = New PupilSchoolViewModelCollection
         Dim rc As ServerReplyContext = Await Me.PupilSchoolViewModelCollection.LoadLookupPupilSchools(Me.ID)

@@ -573,13 +573,13 @@ Public Class QueryViewModel
 
   End Sub
 
-  Public Overrides Async Function GetItem(ID As Guid, Optional ByVal IncludeDependantsMask As Integer = 0) As Task(Of Tortenix.Core.ServerReplyContext)
+  Public Overrides Async Function GetItem(ID As Guid, Optional ByVal IncludeDependantsMask As Integer = 0) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
     ' Stored first because the other overload reads Me.ID.
     Me.ID = ID
     Return Await GetItem(IncludeDependantsMask)
   End Function
 
-  Public Overrides Async Function GetItem(Optional ByVal IncludeDependantsMask As Integer = 0) As Task(Of Tortenix.Core.ServerReplyContext)
+  Public Overrides Async Function GetItem(Optional ByVal IncludeDependantsMask As Integer = 0) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
     Me.IncludeDependantsMask = IncludeDependantsMask
 
@@ -625,7 +625,7 @@ Public Class QueryViewModel
     Return GetQueryReply.ToServerReplyContext()
   End Function
 
-  Public Overrides Async Function GetLookupItem() As Task(Of Tortenix.Core.ServerReplyContext)
+  Public Overrides Async Function GetLookupItem() As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
     If LKViewModel Is Nothing Then
       Using PupilProxy = New PupilProxy
@@ -642,7 +642,7 @@ Public Class QueryViewModel
     End If
   End Function
 
-  Public Overrides Async Function Save() As Task(Of Tortenix.Core.ServerReplyContext)
+  Public Overrides Async Function Save() As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
     Dim Reply = OKToSave()
     ' Returns before StartScreenUpdate, so no screen update is left open. Every later path reaches
     ' EndScreenUpdate.

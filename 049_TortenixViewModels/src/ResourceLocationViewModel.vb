@@ -345,25 +345,25 @@ Public Class ResourceLocationViewModel
         End If
     End Function
 
-    Public Overrides Async Function GetItem(ID as Guid, Optional ByVal IncludeDependantsMask As Integer = 0) As System.Threading.Tasks.Task(Of Core.ServerReplyContext)
+    Public Overrides Async Function GetItem(ID as Guid, Optional ByVal IncludeDependantsMask As Integer = 0) As System.Threading.Tasks.Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         ' The ID is set first because the overload below loads by Me.ID.
         Me.ID = ID
         Return Await GetItem(IncludeDependantsMask)
     End Function
 
-    Public Overrides Async Function GetItem(Optional ByVal IncludeDependantsMask As Integer = 0) As System.Threading.Tasks.Task(Of Core.ServerReplyContext)
+    Public Overrides Async Function GetItem(Optional ByVal IncludeDependantsMask As Integer = 0) As System.Threading.Tasks.Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Me.IncludeDependantsMask = IncludeDependantsMask
         ' When no update is required, an empty reply is returned and nothing is loaded.
-        If Me.UpdateRequired <> True Then Return New Core.ServerReplyContext
+        If Me.UpdateRequired <> True Then Return New Tortenix.Xperios.Core.ServerReplyContext
         Me.LookupsLoaded = Await LoadLookups()
         BeforeGetItem()
         Dim proxy As New DataProxy.ResourceLocationProxy
-        Dim lr As Core.ServerModelReplyContext(Of Models.ResourceLocationModel) = Await proxy.GetResourceLocationAsync(Me.ID, False)
+        Dim lr As Tortenix.Xperios.Core.ServerModelReplyContext(Of Models.ResourceLocationModel) = Await proxy.GetResourceLocationAsync(Me.ID, False)
         ' A successful reply with no model is turned into a failure with a not-found error.
         If lr.Success = True AndAlso (lr.Model Is Nothing) Then
             lr.ResultInformation = ""
             lr.Success = False
-            lr.ErrorContext = New Core.ErrorContext($"ResourceLocation with ID {Me.ID} not found", "", "")
+            lr.ErrorContext = New Tortenix.Xperios.Core.ErrorContext($"ResourceLocation with ID {Me.ID} not found", "", "")
             Return lr.ToServerReplyContext
         End If
         If lr.Success Then
@@ -380,11 +380,11 @@ Public Class ResourceLocationViewModel
         Return lr.ToServerReplyContext()
     End Function
 
-    Public Overrides Async Function GetLookupItem() As Task(Of Core.ServerReplyContext)
+    Public Overrides Async Function GetLookupItem() As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         ' The lookup row is loaded only once. An existing LKViewModel is kept.
-        If Me.LKViewModel IsNot Nothing Then Return New Core.ServerReplyContext()
+        If Me.LKViewModel IsNot Nothing Then Return New Tortenix.Xperios.Core.ServerReplyContext()
         Using proxy As New DataProxy.PupilProxy()
-            Dim LookupItem As Core.ServerModelListReplyContext(Of Models.LKPupilModel) = Await proxy.PupilLookupByPupilIDAsync(Me.ID, False)
+            Dim LookupItem As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Models.LKPupilModel) = Await proxy.PupilLookupByPupilIDAsync(Me.ID, False)
             If LookupItem.Success Then
                 Me.LKViewModel = LookupItem.ModelList(0)
                 Await LoadLookups()
@@ -398,8 +398,8 @@ Public Class ResourceLocationViewModel
 
 #End Region
 #End Region
-    Public Overrides Async Function Save() As System.Threading.Tasks.Task(Of Core.ServerReplyContext)
-        Dim response As Core.ServerReplyContext = Me.OKToSave()
+    Public Overrides Async Function Save() As System.Threading.Tasks.Task(Of Tortenix.Xperios.Core.ServerReplyContext)
+        Dim response As Tortenix.Xperios.Core.ServerReplyContext = Me.OKToSave()
         ' If OKToSave fails, the method returns before any screen update starts.
         If response.Success = False Then Return response 'no need to update
         ' Every path after this reaches EndScreenUpdate unless an exception is thrown.

@@ -376,7 +376,7 @@ Public Class SMSPriceViewModel
 		Me.LookupsLoaded = Await Me.LoadLookups()
 		Me.BeforeGetItem()
 		Dim SMSPriceProxy As New Tortenix.DataProxy.SMSPriceProxy()
-		Dim rc As Tortenix.Core.ServerModelReplyContext(Of Models.SMSPriceModel) = Await SMSPriceProxy.GetSMSPriceAsync(Me.ID, False)
+		Dim rc As Tortenix.Xperios.Core.ServerModelReplyContext(Of Models.SMSPriceModel) = Await SMSPriceProxy.GetSMSPriceAsync(Me.ID, False)
 		If rc.Success Then
 			' The server can report success with no model. That case is turned into a failure with
 			' a not-found message, so ItemModel is never set to Nothing here.
@@ -400,7 +400,7 @@ Public Class SMSPriceViewModel
 	End Function
 
 	Public Overrides Async Function GetLookupItem() As Task(Of ServerReplyContext)
-		Dim rc As Tortenix.Core.ServerModelListReplyContext(Of Tortenix.Models.LKPupilModel)
+		Dim rc As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Models.LKPupilModel)
 		If Me.LKViewModel Is Nothing Then
 			Using PupilProxy As New Tortenix.DataProxy.PupilProxy()
 				rc = Await PupilProxy.PupilLookupByPupilIDAsync(Me.ID, False)

@@ -111,7 +111,7 @@ Public Class SMSPurchaseLogViewModelCollection
         Return ServerReply
     End Function
 
-    Public Async Function UpdateListAsync() As Task(Of Core.ServerReplyContext)
+    Public Async Function UpdateListAsync() As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Dim ServerReply As New ServerReplyContext
         Dim proxy As New DataProxy.SMSPurchaseLogProxy
 

@@ -1074,7 +1074,7 @@ SkipRemission:
                         ProgressAction(0, -1, "")
                         ' The debtor's ID is a parent contact ID, either written above or found on
                         ' the server in CrossRef. ContactModel is left Nothing.
-                        Dim DebtorModel As DebtorModel = New Tortenix.Models.DebtorModel
+                        Dim DebtorModel As DebtorModel = New Tortenix.Xperios.Models.DebtorModel
                         DebtorModel.Debtor = DebtorIL.Debtor
                         DebtorModel.AccountNo = DebtorIL.AccountNo
                         DebtorModel.ContactModel = Nothing

@@ -33,7 +33,7 @@ Public Class School_FindSchoolsViewModelCollection
         Me.ParentContainerViewModel = ParentContainerViewModel
     End Sub
 
-    Private Sub LoadList(ServerReply As Tortenix.Core.ServerModelListReplyContext(Of Tortenix.Models.School_FindSchoolsModel))
+    Private Sub LoadList(ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Models.School_FindSchoolsModel))
         If ServerReply.Success Then
             vmList.Clear()
             For Each ItemModel As Tortenix.Models.School_FindSchoolsModel In ServerReply.ModelList
@@ -72,9 +72,9 @@ Public Class School_FindSchoolsViewModelCollection
         End Get
     End Property
 
-    Public Overloads Async Function GetItems(LikeTown As String, LikeName As String) As Task(Of Tortenix.Core.ServerModelListReplyContext(Of Tortenix.Models.School_FindSchoolsModel))
+    Public Overloads Async Function GetItems(LikeTown As String, LikeName As String) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Models.School_FindSchoolsModel))
         Dim DataProxy As New Tortenix.DataProxy.SchoolProxy()
-        Dim ServerReply As Tortenix.Core.ServerModelListReplyContext(Of Tortenix.Models.School_FindSchoolsModel)
+        Dim ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Models.School_FindSchoolsModel)
         ServerReply = Await DataProxy.FindSchoolsAsync(LikeTown, LikeName, False)
         ' The list is refreshed before the reply is returned. Callers should check Success,
         ' because a failed reply leaves the old rows in place.

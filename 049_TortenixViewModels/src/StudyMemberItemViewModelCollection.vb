@@ -148,9 +148,9 @@ Public Class StudyMemberItemViewModelCollection
 
 #Region "Data"
 
-    Public Overloads Async Function GetItem(ID As Guid) As Task(Of Core.ServerReplyContext)
+    Public Overloads Async Function GetItem(ID As Guid) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Dim proxy As New StudyMemberItemProxy
-        Dim obj As Core.ServerModelReplyContext(Of StudyMemberItemModel) = Await proxy.GetStudyMemberItemAsync(ID, False)
+        Dim obj As Tortenix.Xperios.Core.ServerModelReplyContext(Of StudyMemberItemModel) = Await proxy.GetStudyMemberItemAsync(ID, False)
 
         If obj.Success AndAlso Not obj.Model Is Nothing Then
             Me.vmList.Clear()
@@ -194,8 +194,8 @@ Public Class StudyMemberItemViewModelCollection
 
     End Function
 
-    Public Async Function UpdateListAsync() As Task(Of Core.ServerReplyContext)
-        Dim obj As New Core.ServerReplyContext
+    Public Async Function UpdateListAsync() As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
+        Dim obj As New Tortenix.Xperios.Core.ServerReplyContext
         Dim proxy As New StudyMemberItemProxy
         ' Only entries with pending additions, changes or deletions are sent. If there are none,
         ' no server call is made and a new, empty reply is returned.

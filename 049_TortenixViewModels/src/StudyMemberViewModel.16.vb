@@ -89,11 +89,11 @@ End Sub
 #End Region
 
 #Region "CRUD"
-    Public Overrides Async Function GetItem(ID As System.Guid, Optional IncludeDependantsMask As Integer = 0) As Task(Of Tortenix.Core.ServerReplyContext)
+    Public Overrides Async Function GetItem(ID As System.Guid, Optional IncludeDependantsMask As Integer = 0) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Me.ID = ID
         Return Await GetItem(IncludeDependantsMask)
     End Function
-    Public Overrides Async Function GetItem(Optional IncludeDependantsMask As Integer = 0) As Task(Of Tortenix.Core.ServerReplyContext)
+    Public Overrides Async Function GetItem(Optional IncludeDependantsMask As Integer = 0) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Me.IncludeDependantsMask = IncludeDependantsMask
         ' When no update is required, nothing is fetched and an empty reply is returned.
         If UpdateRequired() Then
@@ -113,7 +113,7 @@ End Sub
                 If (rc.Model Is Nothing) Then
                     rc.ResultInformation = ""
                     rc.Success = False
-                    rc.ErrorContext = New Tortenix.Core.ErrorContext(String.Format("StudyMember with ID {0} not found", ID), "", "")
+                    rc.ErrorContext = New Tortenix.Xperios.Core.ErrorContext(String.Format("StudyMember with ID {0} not found", ID), "", "")
                     Return rc.ToServerReplyContext
                 End If
                 ItemModel = rc.Model
@@ -136,7 +136,7 @@ End Sub
     ''' the server update succeeds but the after-update step fails, Modified stays True and the
     ''' lookup data is not refreshed.
     ''' </summary>
-    Public Overrides Async Function Save() As Task(Of Tortenix.Core.ServerReplyContext)
+    Public Overrides Async Function Save() As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Dim rc = Me.OKToSave
         If rc.Success Then
             rc = Await BeforeUpdateUserCode

@@ -1,4 +1,4 @@
-Imports ORMScope = Tortenix.Core.ViewModels.TortenixCoreEnums.ORMScopeEnum
+Imports ORMScope = Tortenix.Xperios.Core.TortenixCoreEnums.ORMScopeEnum
 Imports Tortenix.Core
 Imports Tortenix.Core.ViewModels
 Imports Zendevio.ViewModels

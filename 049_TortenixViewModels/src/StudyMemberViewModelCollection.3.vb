@@ -11,7 +11,7 @@ Partial Public Class StudyMemberViewModelCollection
   ''' reply to the caller. The other GetItemsBy methods follow the same steps with a different
   ''' filter.
   ''' </summary>
-  Public Async Function GetItemsByPupilID(ByVal PupilID As System.Guid) As Task(Of Core.ServerModelListReplyContext(Of Models.StudyMemberModel))
+  Public Async Function GetItemsByPupilID(ByVal PupilID As System.Guid) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.StudyMemberModel))
 
     Dim proxy As New StudyMemberProxy
     Dim Value = Await proxy.GetStudyMemberByPupilIDAsync(PupilID, False)
@@ -26,7 +26,7 @@ Partial Public Class StudyMemberViewModelCollection
   ''' <summary>
   ''' Returns a List of StudyMemberModel with the given AuditionApplicant ID
   ''' </summary>
-  Public Async Function GetItemsByAuditionApplicant(ByVal AuditionApplicant As System.Guid) As Task(Of Core.ServerModelListReplyContext(Of Models.StudyMemberModel))
+  Public Async Function GetItemsByAuditionApplicant(ByVal AuditionApplicant As System.Guid) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.StudyMemberModel))
 
     Dim proxy As New StudyMemberProxy
     Dim Value = Await proxy.GetStudyMemberByAuditionApplicantAsync(AuditionApplicant, False)
@@ -39,7 +39,7 @@ Partial Public Class StudyMemberViewModelCollection
 
   End Function
 
-  Public Async Function GetItemsByLeaveReason(ByVal LeaveReason As System.Guid) As Task(Of Core.ServerModelListReplyContext(Of Models.StudyMemberModel))
+  Public Async Function GetItemsByLeaveReason(ByVal LeaveReason As System.Guid) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.StudyMemberModel))
 
     Dim proxy As New StudyMemberProxy
     Dim Value = Await proxy.GetStudyMemberByLeaveReasonAsync(LeaveReason, False)
@@ -52,7 +52,7 @@ Partial Public Class StudyMemberViewModelCollection
 
   End Function
 
-  Public Async Function GetItemsByVATCode(ByVal VATCode As System.Guid) As Task(Of Core.ServerModelListReplyContext(Of Models.StudyMemberModel))
+  Public Async Function GetItemsByVATCode(ByVal VATCode As System.Guid) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.StudyMemberModel))
 
     Dim proxy As New StudyMemberProxy
     Dim Value = Await proxy.GetStudyMemberByVATCodeAsync(VATCode, False)
@@ -65,7 +65,7 @@ Partial Public Class StudyMemberViewModelCollection
 
   End Function
 
-  Public Async Function GetItemsByBursary1(ByVal Bursary1 As System.Guid) As Task(Of Core.ServerModelListReplyContext(Of Models.StudyMemberModel))
+  Public Async Function GetItemsByBursary1(ByVal Bursary1 As System.Guid) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.StudyMemberModel))
 
     Dim proxy As New StudyMemberProxy
     Dim Value = Await proxy.GetStudyMemberByBursary1Async(Bursary1, False)

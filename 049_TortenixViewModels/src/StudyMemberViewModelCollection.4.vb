@@ -18,7 +18,7 @@ Partial Public Class StudyMemberViewModelCollection
 #Region "Methods"
 
     
-    Async Overrides Function UpdateListAsync() As Task(Of Core.ServerReplyContext)
+    Async Overrides Function UpdateListAsync() As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         ' This is returned unchanged when no list has anything to send.
         Dim result = New ServerReplyContext
 

@@ -83,7 +83,7 @@ Partial Public Class StudyPaymentViewModel
 					' If nothing returned then this ID is not in the database
 					.ResultInformation = ""
 					.Success = False
-					.ErrorContext = New Tortenix.Core.ErrorContext(String.Format("StudyPayment with ID {0} not found", Me.ID), "", "")
+					.ErrorContext = New Tortenix.Xperios.Core.ErrorContext(String.Format("StudyPayment with ID {0} not found", Me.ID), "", "")
 					Return .ToServerReplyContext
 				End With
 			Else

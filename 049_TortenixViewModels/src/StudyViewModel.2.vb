@@ -2,7 +2,7 @@ Imports Tortenix.Core
 Imports Tortenix.Core.ViewModels
 
 Partial Public Class StudyViewModel
-	Inherits RecordCardBaseViewModel(Of Tortenix.Models.StudyModel)
+	Inherits RecordCardBaseViewModel(Of Tortenix.Xperios.Models.StudyModel)
 
 	Public ReadOnly Property DisplayName As String
 		Get
@@ -175,7 +175,7 @@ Partial Public Class StudyViewModel
 	''' stay in step. Modified is set so that the record counts as changed.
 	''' </summary>
 	Public Function AddStudyItem() As StudyItemViewModel
-		Dim Model As Tortenix.Models.StudyItemModel
+		Dim Model As Tortenix.Xperios.Models.StudyItemModel
 		Dim ViewModel As StudyItemViewModel
 
 		Model = ItemModel.AddStudyItem

@@ -4,7 +4,7 @@ Imports Tortenix.Core
 Imports Tortenix.Models
 Imports Tortenix.Core.ViewModels
 Partial Public Class StudyViewModel
-    Inherits RecordCardBaseViewModel(Of Models.StudyModel)
+    Inherits RecordCardBaseViewModel(Of Tortenix.Xperios.Models.StudyModel)
 
     Public Overrides Async Function GetItem(Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
         Me.IncludeDependantsMask = IncludeDependantsMask

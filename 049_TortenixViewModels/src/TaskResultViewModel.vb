@@ -714,7 +714,7 @@ Public Class TaskResultViewModel
                If serverContext.Model Is Nothing Then
                    serverContext.ResultInformation = ""
                    serverContext.Success = False
-                   serverContext.ErrorContext = New Tortenix.Core.ErrorContext(String.Format("TaskResult with ID {0} not found", Me.ID), "", "")
+                   serverContext.ErrorContext = New Tortenix.Xperios.Core.ErrorContext(String.Format("TaskResult with ID {0} not found", Me.ID), "", "")
                    Return serverContext.ToServerReplyContext
                End If
 			ItemModel = serverContext.Model

@@ -2176,22 +2176,22 @@ Public Class TeacherFTEViewModel
 
 
 #Region " Access to Data on server "
-    Public Overrides Async Function GetItem(ByVal ID As Guid, Optional ByVal IncludeDependantsMask As Integer = 0) As Task(Of Tortenix.Core.ServerReplyContext)
+    Public Overrides Async Function GetItem(ByVal ID As Guid, Optional ByVal IncludeDependantsMask As Integer = 0) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         ' The ID is stored on the view model first because the overload below loads by Me.ID.
         Me.ID = ID
         Return Await Me.GetItem(IncludeDependantsMask)
     End Function
 
-    Public Overrides Async Function GetItem(Optional ByVal IncludeDependantsMask As Integer = 0) As Task(Of Tortenix.Core.ServerReplyContext)
+    Public Overrides Async Function GetItem(Optional ByVal IncludeDependantsMask As Integer = 0) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Dim objTeacherFTEProxy As TeacherFTEProxy
-        Dim svrGetReply As Tortenix.Core.ServerModelReplyContext(Of TeacherFTEModel)
+        Dim svrGetReply As Tortenix.Xperios.Core.ServerModelReplyContext(Of TeacherFTEModel)
 
         ' The mask is stored before UpdateRequired is consulted.
         Me.IncludeDependantsMask = IncludeDependantsMask
         ' When no update is required, the server is not called and the current model stays as it
         ' is.
         If UpdateRequired() = False Then
-            Return New Tortenix.Core.ServerReplyContext
+            Return New Tortenix.Xperios.Core.ServerReplyContext
         End If
         ' Lookups are loaded only for a standalone item, because TeacherLK cannot be read while a
         ' parent collection is set.
@@ -2212,7 +2212,7 @@ Public Class TeacherFTEViewModel
                 ' Item not located
                 svrGetReply.ResultInformation = ""
                 svrGetReply.Success = False
-                svrGetReply.ErrorContext = New Tortenix.Core.ErrorContext(String.Format("TeacherFTE with ID {0} not found", Me.ID), "", "")
+                svrGetReply.ErrorContext = New Tortenix.Xperios.Core.ErrorContext(String.Format("TeacherFTE with ID {0} not found", Me.ID), "", "")
                 Return svrGetReply.ToServerReplyContext
             Else
                 Me.ItemModel = DirectCast(svrGetReply.Model, Tortenix.Models.TeacherFTEModel)
@@ -2239,10 +2239,10 @@ Public Class TeacherFTEViewModel
     ''' hook, the server update, the after-update hook, then the sync copy. An early stop leaves
     ''' Modified as it was.
     ''' </summary>
-    Public Overrides Async Function Save() As Task(Of Tortenix.Core.ServerReplyContext)
-        Dim svrOkToSave As Tortenix.Core.ServerReplyContext
+    Public Overrides Async Function Save() As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
+        Dim svrOkToSave As Tortenix.Xperios.Core.ServerReplyContext
         Dim objTeacherFTEProxy As TeacherFTEProxy
-        Dim svrUpdateReply As Core.ServerReplyContext
+        Dim svrUpdateReply As Tortenix.Xperios.Core.ServerReplyContext
 
         svrOkToSave = OKToSave()
         If svrOkToSave.Success = False Then

@@ -27,7 +27,7 @@ Public Class TeacherQualificationViewModelCollection
 #End Region
 
 #Region "Public Methods"
-    Private Sub LoadList(ByVal ServerReply As Tortenix.Core.ServerModelListReplyContext(Of Models.TeacherQualificationModel))
+    Private Sub LoadList(ByVal ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Models.TeacherQualificationModel))
         ' On a failed reply the current items are kept. Selection is still reset if the list has
         ' items.
         If ServerReply.Success = True Then
@@ -106,8 +106,8 @@ Public Class TeacherQualificationViewModelCollection
 #End Region
 
 #Region "Load data"
-    Public Async Function GetItem(ByVal ID As Guid) As Task(Of Core.ServerReplyContext)
-        Dim ServerReply As Core.ServerModelReplyContext(Of Models.TeacherQualificationModel)
+    Public Async Function GetItem(ByVal ID As Guid) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
+        Dim ServerReply As Tortenix.Xperios.Core.ServerModelReplyContext(Of Models.TeacherQualificationModel)
 
         Dim Proxy As New DataProxy.TeacherQualificationProxy
         ServerReply = Await Proxy.GetTeacherQualificationAsync(ID, False)
@@ -133,8 +133,8 @@ Public Class TeacherQualificationViewModelCollection
         Return ServerReply
     End Function
 
-    Public Async Function GetItemsByTeacherID(ByVal TeacherID As Guid) As Task(Of Core.ServerModelListReplyContext(Of Models.TeacherQualificationModel))
-        Dim ServerReply As Core.ServerModelListReplyContext(Of Models.TeacherQualificationModel)
+    Public Async Function GetItemsByTeacherID(ByVal TeacherID As Guid) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of Models.TeacherQualificationModel))
+        Dim ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Models.TeacherQualificationModel)
 
         Dim Proxy As New DataProxy.TeacherQualificationProxy
         ServerReply = Await Proxy.GetTeacherQualificationByTeacherIDAsync(TeacherID, False)
@@ -154,8 +154,8 @@ Public Class TeacherQualificationViewModelCollection
     ''' Save runs in three server calls: lookup sync, then deletes, then the full update. The first
     ''' failed reply is returned and the later calls are skipped.
     ''' </summary>
-    Public Async Function UpdateListAsync() As Task(Of Core.ServerReplyContext)
-        Dim ServerReply As New Core.ServerReplyContext
+    Public Async Function UpdateListAsync() As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
+        Dim ServerReply As New Tortenix.Xperios.Core.ServerReplyContext
         Dim Proxy As New DataProxy.TeacherQualificationProxy
 
         Dim SyncList As New List(Of Models.syncTeacherQualificationModel)

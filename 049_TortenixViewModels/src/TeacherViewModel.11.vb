@@ -12,7 +12,7 @@ Partial Public Class TeacherViewModel
     ''' EnableAccess is not awaited, so True here only means the command was recognised; its outcome
     ''' shows later through messages and the toolbar.
     ''' </summary>
-    Public Overrides Async Function ProcessCommandAsync(Param As String) As Task(Of Core.CommandReplyContext)
+    Public Overrides Async Function ProcessCommandAsync(Param As String) As Task(Of Tortenix.Xperios.Core.CommandReplyContext)
         Dim bob As String
         bob = Param
         Select Case bob

@@ -1460,7 +1460,7 @@ Public Class TortenixFormItemViewModel
         If (TempReply.Model Is Nothing) Then
           TempReply.ResultInformation = ""
           TempReply.Success = False
-          TempReply.ErrorContext = New Tortenix.Core.ErrorContext($"TortenixFormItem with ID {ID} not found", "", "")
+          TempReply.ErrorContext = New Tortenix.Xperios.Core.ErrorContext($"TortenixFormItem with ID {ID} not found", "", "")
           Return TempReply.ToServerReplyContext
         Else
           ItemModel = TempReply.Model

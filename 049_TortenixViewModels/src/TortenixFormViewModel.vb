@@ -331,7 +331,7 @@ Public Class TortenixFormViewModel
   Public Function AddTortenixFormItem() As TortenixFormItemViewModel
     ' The item model is created by the record first, then wrapped by the collection. Setting
     ' Modified marks the form as changed even before any field is edited.
-    Dim TortenixFormItemModel As Models.TortenixFormItemModel = ItemModel.AddTortenixFormItem()
+    Dim TortenixFormItemModel As Tortenix.Xperios.Models.TortenixFormItemModel = ItemModel.AddTortenixFormItem()
     Dim TortenixFormItemViewModel As TortenixFormItemViewModel = TortenixFormItemViewModelCollection.Add(TortenixFormItemModel)
     Modified = True
     Return TortenixFormItemViewModel

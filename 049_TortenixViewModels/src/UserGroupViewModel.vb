@@ -320,7 +320,7 @@ Public Class UserGroupViewModel
 
 #End Region
 
-    Public Overrides Async Function GetItem(ID As Guid, Optional IncludeDependantsMask As Integer = 0) As Task(Of Tortenix.Core.ServerReplyContext)
+    Public Overrides Async Function GetItem(ID As Guid, Optional IncludeDependantsMask As Integer = 0) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         'Set ID - this will also clear the ItemModel if the property has changed,
         Me.ID = ID
         Return Await GetItem(IncludeDependantsMask)

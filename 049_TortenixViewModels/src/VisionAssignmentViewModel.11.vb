@@ -22,10 +22,10 @@ Partial Public Class VisionAssignmentViewModel
     <System.Diagnostics.CodeAnalysis.SuppressMessage("Microsoft.Design", "CA1007")>
     <System.Diagnostics.CodeAnalysis.SuppressMessage("Microsoft.Design", "CA1004")>
     <System.Diagnostics.DebuggerStepThrough>
-    Public Overrides Async Function Save() As Task(Of Tortenix.Core.ServerReplyContext)
+    Public Overrides Async Function Save() As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         ' Each step runs only if every earlier one succeeded, and the first failing reply is what
         ' gets returned.
-        Dim srcSave As Tortenix.Core.ServerReplyContext = OKToSave()
+        Dim srcSave As Tortenix.Xperios.Core.ServerReplyContext = OKToSave()
 
         If srcSave.Success = True Then
             srcSave = Await BeforeUpdateUserCode()

@@ -59,7 +59,7 @@ Public Class VisionAssignment_Select_VisionAssignmentByModeratorViewModelCollect
 
 #End Region
 
-    Private Sub LoadList(ServerReply As Core.ServerModelListReplyContext(Of VisionAssignment_Select_VisionAssignmentByModeratorModel))
+    Private Sub LoadList(ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of VisionAssignment_Select_VisionAssignmentByModeratorModel))
 
         ' On a failed reply the current list is kept as it was, and the selection step below
         ' still runs against it.
@@ -123,7 +123,7 @@ Public Class VisionAssignment_Select_VisionAssignmentByModeratorViewModelCollect
 
 #Region " Data Access "
 
-    Async Function GetItems(Moderator As Guid, VisionPeriod As Guid) As Task(Of Core.ServerModelListReplyContext(Of VisionAssignment_Select_VisionAssignmentByModeratorModel))
+    Async Function GetItems(Moderator As Guid, VisionPeriod As Guid) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of VisionAssignment_Select_VisionAssignmentByModeratorModel))
 
         Dim DP = New VisionAssignmentProxy
         Dim ServerReply = Await DP.Select_VisionAssignmentByModeratorAsync(Moderator, VisionPeriod, False)

@@ -36,7 +36,7 @@ Public Class VisionAssignment_Select_VisionAssignmentByPeriodVisionWorkflowViewM
     Me.ParentContainerViewModel = ParentContainerViewModel
   End Sub
 
-  Private Sub LoadList(ServerReply As Core.ServerModelListReplyContext(Of VisionAssignment_Select_VisionAssignmentByPeriodVisionWorkflowModel))
+  Private Sub LoadList(ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of VisionAssignment_Select_VisionAssignmentByPeriodVisionWorkflowModel))
 
     ' A failed reply leaves the previous list untouched, and no change notices are raised.
     If ServerReply.Success Then
@@ -79,7 +79,7 @@ Public Class VisionAssignment_Select_VisionAssignmentByPeriodVisionWorkflowViewM
   ''' The list is loaded before the reply is returned; callers still get the reply on failure so
   ''' they can read Success.
   ''' </summary>
-  Public Async Function GetItems(VisionPeriod As Guid, VisionWorkflow As Guid) As Task(Of Core.ServerModelListReplyContext(Of VisionAssignment_Select_VisionAssignmentByPeriodVisionWorkflowModel))
+  Public Async Function GetItems(VisionPeriod As Guid, VisionWorkflow As Guid) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of VisionAssignment_Select_VisionAssignmentByPeriodVisionWorkflowModel))
 
     Dim DAL As New VisionAssignmentProxy
     Dim ServerReply = Await DAL.Select_VisionAssignmentByPeriodVisionWorkflowAsync(VisionPeriod, VisionWorkflow, False)

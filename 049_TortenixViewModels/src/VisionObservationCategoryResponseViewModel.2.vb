@@ -25,13 +25,13 @@ Partial Public Class VisionObservationCategoryResponseViewModel
     ''' <summary>
     ''' The key is set first because the overload below fetches by Me.ID.
     ''' </summary>
-    Public Overrides Async Function GetItem(ID As Guid, Optional IncludeDependantsMask As Integer = 0) As Task(Of Core.ServerReplyContext)
+    Public Overrides Async Function GetItem(ID As Guid, Optional IncludeDependantsMask As Integer = 0) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Me.ID = ID
         Dim GetItemResult As ServerReplyContext = Await GetItem(IncludeDependantsMask)
         Return GetItemResult
     End Function
 
-    Public Overrides Async Function GetItem(Optional ByVal IncludeDependantsMask As Integer = 0) As Task(Of Core.ServerReplyContext)
+    Public Overrides Async Function GetItem(Optional ByVal IncludeDependantsMask As Integer = 0) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
         'Set the IncludeDependantsMask
         Me.IncludeDependantsMask = IncludeDependantsMask

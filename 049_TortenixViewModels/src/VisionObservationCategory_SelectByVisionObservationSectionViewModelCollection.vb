@@ -36,7 +36,7 @@ Public Class VisionObservationCategory_SelectByVisionObservationSectionViewModel
 #End Region
 
 #Region "LoadList"
-  Private Sub LoadList(ServerReply As Core.ServerModelListReplyContext(Of VisionObservationCategory_SelectByVisionObservationSectionModel))
+  Private Sub LoadList(ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of VisionObservationCategory_SelectByVisionObservationSectionModel))
     If ServerReply.Success Then
       ' The list is cleared only on success, so a failed request never empties what is already
       ' shown.
@@ -75,7 +75,7 @@ Public Class VisionObservationCategory_SelectByVisionObservationSectionViewModel
 #End Region
 
 #Region "GetItems"
-  Public Async Function GetItems(VisionObservationSection As Guid, VisionObservationSectionResponse As Guid) As Task(Of Core.ServerModelListReplyContext(Of VisionObservationCategory_SelectByVisionObservationSectionModel))
+  Public Async Function GetItems(VisionObservationSection As Guid, VisionObservationSectionResponse As Guid) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of VisionObservationCategory_SelectByVisionObservationSectionModel))
     Dim DataProxy = New VisionObservationCategoryProxy
     Dim ServerReply = Await DataProxy.SelectByVisionObservationSectionAsync(VisionObservationSection,
                                                              VisionObservationSectionResponse,

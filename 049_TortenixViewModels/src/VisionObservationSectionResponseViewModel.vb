@@ -1399,7 +1399,7 @@ Partial Public Class VisionObservationSectionResponseViewModel
   ''' <param name="ID">Record ID of the item to retrieve.</param>
   ''' <param name="IncludeDependantsMask">Masks intiating the return of any linked records on other tables which are linked to the main record selected</param>
   ''' <remarks></remarks>
-  Public Overrides Async Function GetItem(ByVal ID As System.Guid, Optional IncludeDependantsMask As Integer = 0) As Task(Of Tortenix.Core.ServerReplyContext)
+  Public Overrides Async Function GetItem(ByVal ID As System.Guid, Optional IncludeDependantsMask As Integer = 0) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
     ' The ID is stored first because the overload below loads by Me.ID.
     Me.ID = ID
     Return Await GetItem(IncludeDependantsMask)
@@ -1412,9 +1412,9 @@ Partial Public Class VisionObservationSectionResponseViewModel
   ''' <remarks></remarks>
   ''' <exception cref="System.Data.SqlClient.SqlException"></exception>
   ''' <exception cref="System.Exception"></exception>
-  Public Overrides Async Function GetItem(Optional ByVal IncludeDependantsMask As Integer = 0) As Task(Of Tortenix.Core.ServerReplyContext)
+  Public Overrides Async Function GetItem(Optional ByVal IncludeDependantsMask As Integer = 0) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
     Dim VisionObservationSectionResponseProxy As VisionObservationSectionResponseProxy
-    Dim VisionObservationSectionResponseResult As Tortenix.Core.ServerModelReplyContext(Of VisionObservationSectionResponseModel)
+    Dim VisionObservationSectionResponseResult As Tortenix.Xperios.Core.ServerModelReplyContext(Of VisionObservationSectionResponseModel)
     'BeginGetter Method to create a proxy to dataproxy for tblVisionObservationSectionResponse
     Me.IncludeDependantsMask = IncludeDependantsMask
     ' When no update is required, this returns a fresh reply without touching the proxy, the
@@ -1464,8 +1464,8 @@ Partial Public Class VisionObservationSectionResponseViewModel
   'Saves the VisionObservationSectionResponseModel to the DataBase via the VisionObservationSectionResponseProxy.
   'All Validation, Business and Security rules are run before before the Data Object is committed to the database.
   'The UserCode Section wraps the Updates and/or Deletes so that the UserCode can be executed in a single transaction with any user sql calls.
-  Public Overrides Async Function Save() As Task(Of Tortenix.Core.ServerReplyContext)
-    Dim ReplyContext As Tortenix.Core.ServerReplyContext = OKToSave()
+  Public Overrides Async Function Save() As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
+    Dim ReplyContext As Tortenix.Xperios.Core.ServerReplyContext = OKToSave()
     If Not ReplyContext.Success Then
       Return ReplyContext
     End If

@@ -820,7 +820,7 @@ Public Class VisionObservationSectionViewModel
             If rc.Model Is Nothing Then
                 rc.ResultInformation = ""
                 rc.Success = False
-                rc.ErrorContext = New Core.ErrorContext(String.Format("VisionObservationSection with ID {0} not found", Me.ID), "", "")
+                rc.ErrorContext = New Tortenix.Xperios.Core.ErrorContext(String.Format("VisionObservationSection with ID {0} not found", Me.ID), "", "")
                 Return rc.ToServerReplyContext()
             Else
                 Me.ItemModel = rc.Model

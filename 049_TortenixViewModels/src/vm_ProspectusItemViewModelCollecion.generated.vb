@@ -2,20 +2,6 @@ Partial Public Class ProspectusItemViewModelCollection
 
 #Region " Lookup Lists "
 
-    Public Overridable Property TortenixFormLK() As List(Of LKTortenixFormViewModel)
-        Get
-            If ParentCollection IsNot Nothing Then
-                Return ParentCollection.TortenixFormLK
-            Else
-                Return m_TortenixFormLK
-            End If
-        End Get
-        Set(value As List(Of LKTortenixFormViewModel))
-            If Me.ChangePropertyValue(m_TortenixFormLK, value) Then
-                RaisePropertyChanged("TortenixForm")
-            End If
-        End Set
-    End Property
 
     Private m_ProspectusLK As List(Of LKProspectusViewModel)
     Public Overridable Property ProspectusLK() As List(Of LKProspectusViewModel)
@@ -30,20 +16,6 @@ Partial Public Class ProspectusItemViewModelCollection
         End Set
     End Property
 
-    Public Overridable Property TeacherLK() As List(Of LKTeacherViewModel)
-        Get
-            If ParentCollection IsNot Nothing Then
-                Return ParentCollection.TeacherLK
-            Else
-                Return m_TeacherLK
-            End If
-        End Get
-        Set(value As List(Of LKTeacherViewModel))
-            If Me.ChangePropertyValue(m_TeacherLK, value) Then
-                RaisePropertyChanged("Teacher")
-            End If
-        End Set
-    End Property
 
 
 #End Region

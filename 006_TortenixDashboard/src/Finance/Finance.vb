@@ -6,14 +6,14 @@ Namespace Finance
     Public Module Finance
 
 
-        Private tblDebtorPaymentInterface As Models.tblDebtorPaymentInterface
+        Private tblDebtorPaymentInterface As DataObject.Models.tblDebtorPaymentInterface
 
         ''' <summary>
         ''' Imports every file in FolderPath using the layout for CustomerNo. Each good file is
         ''' saved, moved to the Archive subfolder and added to tblDebtorPaymentInterfaceList.
         ''' Returns the collected error text, which is empty when every file succeeded.
         ''' </summary>
-        Public Function ImportDebtorPayment(ConnectionKey As ConnectionContext, UpdateContext As UpdateContext, CustomerNo As Integer, FolderPath As String, tblDebtorPaymentInterfaceList As List(Of Models.tblDebtorPaymentInterface)) As String
+        Public Function ImportDebtorPayment(ConnectionKey As ConnectionContext, UpdateContext As UpdateContext, CustomerNo As Integer, FolderPath As String, tblDebtorPaymentInterfaceList As List(Of DataObject.Models.tblDebtorPaymentInterface)) As String
 
             Dim di As New IO.DirectoryInfo(FolderPath)
             Dim strText As String = ""
@@ -29,7 +29,7 @@ Namespace Finance
             For Each file As IO.FileInfo In di.GetFiles()
 
                 ' File loop
-                Dim tblDebtorPaymentInterface As New Models.tblDebtorPaymentInterface
+                Dim tblDebtorPaymentInterface As New DataObject.Models.tblDebtorPaymentInterface
 
                 Try
 
@@ -87,7 +87,7 @@ Namespace Finance
                                             Throw New InvalidOperationException($"Invalid Check digit on line {rowCount + 1} in File {file.FullName}")
                                         Else
                                             'Add Line
-                                            Dim tblDebtorPaymentInterfaceLine As New Models.tblDebtorPaymentInterfaceLine
+                                            Dim tblDebtorPaymentInterfaceLine As New DataObject.Models.tblDebtorPaymentInterfaceLine
                                             With tblDebtorPaymentInterfaceLine
                                                 .TransId = tblDebtorPaymentInterface.TransID
                                                 .PaymentRef = Values(0)
@@ -132,7 +132,7 @@ Namespace Finance
                                         Else
                                             'Add Line
                                             rowCount += 1
-                                            Dim tblDebtorPaymentInterfaceLine As New Models.tblDebtorPaymentInterfaceLine
+                                            Dim tblDebtorPaymentInterfaceLine As New DataObject.Models.tblDebtorPaymentInterfaceLine
                                             With tblDebtorPaymentInterfaceLine
                                                 .TransId = tblDebtorPaymentInterface.TransID
                                                 .PaymentRef = Values(1)
@@ -186,7 +186,7 @@ Namespace Finance
                                             Throw New InvalidOperationException($"Invalid Check digit on line {rowCount + 1} in File {file.FullName}")
                                         Else
                                             'Add Line
-                                            Dim tblDebtorPaymentInterfaceLine As New Models.tblDebtorPaymentInterfaceLine
+                                            Dim tblDebtorPaymentInterfaceLine As New DataObject.Models.tblDebtorPaymentInterfaceLine
                                             With tblDebtorPaymentInterfaceLine
                                                 .PaymentRef = Values(1)
                                                 .TransRef = Mid(Values(2), 1, Values(2).Length - 1)
@@ -246,7 +246,7 @@ Namespace Finance
                                             Throw New InvalidOperationException($"Invalid Check digit on line {rowCount + 1} in File {file.FullName}")
                                         Else
                                             'Add Line
-                                            Dim tblDebtorPaymentInterfaceLine As New Models.tblDebtorPaymentInterfaceLine
+                                            Dim tblDebtorPaymentInterfaceLine As New DataObject.Models.tblDebtorPaymentInterfaceLine
                                             With tblDebtorPaymentInterfaceLine
                                                 .TransId = tblDebtorPaymentInterface.TransID
                                                 .PaymentRef = Values(0)
@@ -297,7 +297,7 @@ Namespace Finance
                                             End If
                                         End If
                                         'Add Line
-                                        Dim tblDebtorPaymentInterfaceLine As New Models.tblDebtorPaymentInterfaceLine
+                                        Dim tblDebtorPaymentInterfaceLine As New DataObject.Models.tblDebtorPaymentInterfaceLine
                                         With tblDebtorPaymentInterfaceLine
                                             .TransId = tblDebtorPaymentInterface.TransID
                                             ' Every line in the file gets the same PaymentRef: the
@@ -325,7 +325,7 @@ Namespace Finance
                                     Dim paymentLine = New PaymentLineSolvifen("|", "ddMMyyyy", 256)
 
                                     If paymentLine.ProcessLine(storeStream.ReadLine()) Then
-                                        Dim tblDebtorPaymentInterfaceLine As New Models.tblDebtorPaymentInterfaceLine With {
+                                        Dim tblDebtorPaymentInterfaceLine As New DataObject.Models.tblDebtorPaymentInterfaceLine With {
                                            .TransLineNo = lineCount,
                                            .PaymentRef = paymentLine.PaymentRef,
                                            .TransRef = paymentLine.OrigTransNo,
@@ -351,7 +351,7 @@ Namespace Finance
 
                                     If paymentLine.ProcessLine(storeStream.ReadLine()) Then
 
-                                        Dim tblDebtorPaymentInterfaceLine As New Models.tblDebtorPaymentInterfaceLine With {
+                                        Dim tblDebtorPaymentInterfaceLine As New DataObject.Models.tblDebtorPaymentInterfaceLine With {
                                            .TransLineNo = lineCount,
                                            .PaymentRef = paymentLine.ReceiptReference,
                                            .TransRef = paymentLine.InvoiceNumber,
@@ -401,7 +401,7 @@ Namespace Finance
                                         Else
                                             rowCount += 1
                                             'Create Debtor Interface Line
-                                            Dim tblDebtorPaymentInterfaceLine As New Models.tblDebtorPaymentInterfaceLine
+                                            Dim tblDebtorPaymentInterfaceLine As New DataObject.Models.tblDebtorPaymentInterfaceLine
                                             With tblDebtorPaymentInterfaceLine
                                                 .TransId = tblDebtorPaymentInterface.TransID
                                                 ' DateTime.TryParse uses the current culture, so the
@@ -429,7 +429,7 @@ Namespace Finance
                                                 'Validate Account No and Trans Ref
                                                 If .AccountNo = "" AndAlso .TransRef = "" Then Throw New InvalidOperationException($"Both invoice number and account number fields are blank on line {rowCount}. Atleast one of these fields must be populated.")
 
-                                                Dim tblDebtor As Models.tblDebtor = Nothing
+                                                Dim tblDebtor As DataObject.Models.tblDebtor = Nothing
                                                 If .AccountNo <> "" Then
                                                     Using cls As New Debtor(ConnectionKey)
                                                         tblDebtor = cls.GetDebtorByAccountNo(.AccountNo)
@@ -438,7 +438,7 @@ Namespace Finance
                                                 End If
 
                                                 If .TransRef <> "" Then
-                                                    Dim tblDLInvoice As Models.tblDLInvoice
+                                                    Dim tblDLInvoice As DataObject.Models.tblDLInvoice
                                                     Using cls As New DLInvoice(ConnectionKey)
                                                         tblDLInvoice = cls.GetDLInvoiceByInvoiceNo(.TransRef)
                                                     End Using
@@ -520,7 +520,7 @@ Namespace Finance
         ''' </summary>
         Public Function ProcessDebtorPayment(ByVal ConnectionKey As ConnectionContext,
                                              ByVal UpdateContext As UpdateContext,
-                                             ByVal tblDebtorPaymentInterfaceList As List(Of Models.tblDebtorPaymentInterface),
+                                             ByVal tblDebtorPaymentInterfaceList As List(Of DataObject.Models.tblDebtorPaymentInterface),
                                              ByVal SetProgressMaximum As [Delegate],
                                              ByVal SetProgressValue As [Delegate],
                                              ByVal setStatusText As [Delegate]) As String
@@ -529,7 +529,7 @@ Namespace Finance
             ' The maximum counts every line, including those in batches and lines skipped below,
             ' so the progress value may not reach it.
             Dim intItemCount As Integer = 0
-            For Each item As Models.tblDebtorPaymentInterface In tblDebtorPaymentInterfaceList
+            For Each item As DataObject.Models.tblDebtorPaymentInterface In tblDebtorPaymentInterfaceList
                 intItemCount += item.tblDebtorPaymentInterfaceLines.Count
             Next
 
@@ -538,26 +538,26 @@ Namespace Finance
             SetProgressValue.DynamicInvoke(0)
             setStatusText.DynamicInvoke(String.Format("Validating Items (0/{0})", intItemCount))
             Dim strErrors As New System.Text.StringBuilder
-            For Each item As Models.tblDebtorPaymentInterface In tblDebtorPaymentInterfaceList
+            For Each item As DataObject.Models.tblDebtorPaymentInterface In tblDebtorPaymentInterfaceList
 
                 ' Deleted batches are skipped (such as those rolled back after a failed archive),
                 ' along with those whose status is "P" or "D". Status "R", set by layouts 52 and
                 ' 1052, is still processed.
-                If item.ChangeTracker.State <> Models.ObjectState.Deleted AndAlso item.TransStatus <> "P" AndAlso item.TransStatus <> "D" Then
+                If item.ChangeTracker.State <> DataObject.Models.ObjectState.Deleted AndAlso item.TransStatus <> "P" AndAlso item.TransStatus <> "D" Then
                     ' These two lists live for the whole batch. CreateReceiptFromInvoice reads
                     ' ledgerAllocations and appends to it, so a second payment against the same
                     ' invoice in one file sees the amounts the first payment has already
                     ' allocated. Both lists are saved only at the end, together with the batch.
                     Try
                         ' List of Updated Ledger Allocations pending Creation 
-                        Dim ledgerAllocations As New List(Of Models.tblLedgerAllocation)
+                        Dim ledgerAllocations As New List(Of DataObject.Models.tblLedgerAllocation)
                         ' List of New Payment pending Creation 
-                        Dim Payments As New List(Of Models.tblPayslip)
-                        For Each payment As Models.tblDebtorPaymentInterfaceLine In item.tblDebtorPaymentInterfaceLines
+                        Dim Payments As New List(Of DataObject.Models.tblPayslip)
+                        For Each payment As DataObject.Models.tblDebtorPaymentInterfaceLine In item.tblDebtorPaymentInterfaceLines
                             intCurrentItem += 1
                             SetProgressValue.DynamicInvoke(intCurrentItem)
                             setStatusText.DynamicInvoke(String.Format("Processing Items  ({0}/{1})", intCurrentItem, intItemCount))
-                            If payment.ChangeTracker.State <> Models.ObjectState.Deleted AndAlso payment.TransStatus <> "P" AndAlso payment.TransStatus <> "D" Then
+                            If payment.ChangeTracker.State <> DataObject.Models.ObjectState.Deleted AndAlso payment.TransStatus <> "P" AndAlso payment.TransStatus <> "D" Then
                                 ' Without an invoice number the payment is not allocated. It is
                                 ' posted as a single receipt line against the debtor.
                                 If String.IsNullOrEmpty(payment.TransRef) Then
@@ -566,17 +566,17 @@ Namespace Finance
                                         Throw New InvalidOperationException("Process Failed - Invoice number or Account number is required and cound not be found")
                                     End If
                                     'Get Debtor
-                                    Dim tblDebtor As Models.tblDebtor
+                                    Dim tblDebtor As DataObject.Models.tblDebtor
                                     Using cls As New Debtor(ConnectionKey)
                                         tblDebtor = cls.GetDebtorByAccountNo(payment.AccountNo)
                                     End Using
                                     If tblDebtor Is Nothing Then Throw New InvalidOperationException($"Process Failed - Debtor with Account No: {payment.AccountNo} cound not be found")
                                     ' Create the RCPT record to balance the LPY record                             
-                                    Dim tblPayslip = New Models.tblPayslip()
+                                    Dim tblPayslip = New DataObject.Models.tblPayslip()
                                     tblPayslip.StartTrackingAll
 
 
-                                    Dim tblPayslipLine As New Models.tblPayslipLine
+                                    Dim tblPayslipLine As New DataObject.Models.tblPayslipLine
                                     Dim IsAllocated As Boolean = False
 
                                     tblPayslip.TransValue = payment.TransValue
@@ -617,7 +617,7 @@ Namespace Finance
                                     'The "net off" process will now run automatically on create
                                 Else
                                     'Trans Ref Has been input - Create the Receipt
-                                    Dim tblDLInvoice As Models.tblDLInvoice
+                                    Dim tblDLInvoice As DataObject.Models.tblDLInvoice
                                     Using cls As New DLInvoice(ConnectionKey)
                                         ' A TransRef that is not an integer throws here and fails
                                         ' the whole batch.
@@ -627,14 +627,14 @@ Namespace Finance
 
 
                                     'Get Current Allocations for the Invoice
-                                    Dim tblLedgerAllocations As List(Of Models.tblLedgerAllocation)
+                                    Dim tblLedgerAllocations As List(Of DataObject.Models.tblLedgerAllocation)
                                     Using cls As New LedgerAllocation(ConnectionKey)
                                         tblLedgerAllocations = cls.GetLedgerAllocationListByInvoice(tblDLInvoice.TransID)
                                     End Using
 
                                     'Add any ledger allocations for the invoice that have any an amout allocated
                                     ' Using 'Any' instead of 'Contains' to prevent duplicate LedgerAllocationID's 
-                                    For Each tblLedgerAllocation As Models.tblLedgerAllocation In tblLedgerAllocations
+                                    For Each tblLedgerAllocation As DataObject.Models.tblLedgerAllocation In tblLedgerAllocations
                                         If Not ledgerAllocations.Any(Function(O) O.LedgerAllocationID = tblLedgerAllocation.LedgerAllocationID) Then
                                             ledgerAllocations.Add(tblLedgerAllocation)
                                         End If
@@ -685,19 +685,19 @@ Namespace Finance
         ''' over the invoice lines. New allocations are appended to tblLedgerAllocationList. Nothing
         ''' is saved here.
         ''' </summary>
-        Public Function CreateReceiptFromInvoice(ConnectionKey As ConnectionContext, tblDLInvoice As Models.tblDLInvoice, AmountPaid As Decimal, PaymentDate As DateTime, PaymentType As Payslip.ReceiptType, ReceipRef As String, LineNarrative As String, ChequeNo As String, ByRef tblLedgerAllocationList As List(Of Models.tblLedgerAllocation)) As List(Of Models.tblPayslip)
+        Public Function CreateReceiptFromInvoice(ConnectionKey As ConnectionContext, tblDLInvoice As DataObject.Models.tblDLInvoice, AmountPaid As Decimal, PaymentDate As DateTime, PaymentType As Payslip.ReceiptType, ReceipRef As String, LineNarrative As String, ChequeNo As String, ByRef tblLedgerAllocationList As List(Of DataObject.Models.tblLedgerAllocation)) As List(Of DataObject.Models.tblPayslip)
 
             'Create a Payment Record
             'Does not create a Transaction, I will have to be finalised
 
-            Dim Payments As New List(Of Models.tblPayslip)
+            Dim Payments As New List(Of DataObject.Models.tblPayslip)
 
-            Dim tblPayslip = New Models.tblPayslip()
+            Dim tblPayslip = New DataObject.Models.tblPayslip()
 
             tblPayslip.StartTrackingAll
 
 
-            Dim tblPayslipLine As New Models.tblPayslipLine
+            Dim tblPayslipLine As New DataObject.Models.tblPayslipLine
             Dim IsAllocated As Boolean = False
 
             tblPayslip.TransValue = AmountPaid
@@ -746,7 +746,7 @@ Namespace Finance
                     ' same batch then sees TotalPaid 80 and allocates only 20.
                     If AmountLeft > 0 Then
                         Dim AmountPaidOnLine = If(AmountLeft > RunningTotal, RunningTotal, AmountLeft)
-                        Dim tblLedgerAllocation As New Models.tblLedgerAllocation
+                        Dim tblLedgerAllocation As New DataObject.Models.tblLedgerAllocation
                         ' The debit side is stored negative. The TotalPaid calculation above
                         ' relies on this sign.
                         tblLedgerAllocation.Amount = -AmountPaidOnLine
@@ -758,7 +758,7 @@ Namespace Finance
                         tblLedgerAllocation.CreditTransType = 520
                         tblLedgerAllocationList.Add(tblLedgerAllocation)
 
-                        Dim tblPayslipSubLine As New Models.tblPayslipSubLine
+                        Dim tblPayslipSubLine As New DataObject.Models.tblPayslipSubLine
                         tblPayslipSubLine.TransLineID = tblPayslipLine.TransLineId
                         tblPayslipSubLine.AssignedValue = AmountPaidOnLine
                         tblPayslipSubLine.LedgerCodeId = tblDLInvoiceLine.LedgerCodeID

@@ -368,7 +368,7 @@ Public Class DesignUICanvas
                 ' Visible children get consecutive z-indices from 1 in Children order. The Max
                 ' always yields the incremented value, so three visible children get 1, 2 and 3.
                 ' Hidden and collapsed children keep their index.
-                Canvas.SetZIndex(Children(zindex), Math.Max(Threading.Interlocked.Increment(nextZIndex), nextZIndex - 1))
+                Canvas.SetZIndex(Children(zindex), Math.Max(System.Threading.Interlocked.Increment(nextZIndex), nextZIndex - 1))
             End If
         Next
     End Sub
@@ -383,7 +383,7 @@ Public Class DesignUICanvas
         Dim firstZIndex As Integer = -1                                                 'Find the Z-Index of the first non-collapsed element
         If moveToFront Then
             For Each child As UIElement In Children
-                If child.Visibility <> Visibility.Collapsed Then Threading.Interlocked.Increment(firstZIndex)
+                If child.Visibility <> Visibility.Collapsed Then System.Threading.Interlocked.Increment(firstZIndex)
             Next
         Else
             firstZIndex = 0
