@@ -901,7 +901,7 @@ Public Class TortenixHTML
     ''' </summary>
     Private Sub SetupFontSizeComboBox()
         Dim FontSize As ComboBoxTool = ParentHTMLRibbonTab.Ribbon.ToolbarsManager.Tools(m_Suffix & "FontSize")
-        FontSize.DropDownStyle = DropDownStyle.Default
+        FontSize.DropDownStyle = UltraWinToolbars.DropDownStyle.Default
         FontSize.AutoComplete = True
         FontSize.SharedProps.ToolTipText = "Select Font Size"
         For i As Int16 = 1 To 7
@@ -912,7 +912,7 @@ Public Class TortenixHTML
 
     Private Sub SetupFontComboBox()
         Dim FontNames As ComboBoxTool = ParentHTMLRibbonTab.Ribbon.ToolbarsManager.Tools(m_Suffix & "Font")
-        FontNames.DropDownStyle = DropDownStyle.Default
+        FontNames.DropDownStyle = UltraWinToolbars.DropDownStyle.Default
         FontNames.AutoComplete = True
         FontNames.SharedProps.ToolTipText = "Select Font"
 

@@ -266,3 +266,217 @@ Namespace Infragistics.Win.UltraWinListView
     End Enum
 
 End Namespace
+
+Namespace Infragistics.Win.UltraWinEditors
+
+    Partial Public Class UltraOptionSet
+        ''' <summary>The option set's items as a value list (the same item objects).</summary>
+        Public ReadOnly Property ValueList As ValueList
+            Get
+                Dim list As New ValueList()
+                For Each i As ValueListItem In Items
+                    list.ValueListItems.Add(i)
+                Next
+                Return list
+            End Get
+        End Property
+    End Class
+
+End Namespace
+
+Namespace Infragistics.Win.UltraWinSpellChecker
+
+    Partial Public Class UltraSpellChecker
+        ''' <summary>The word list's file; the stand-in keeps the name and checks nothing against it.</summary>
+        Public Property Dictionary As String
+        Public Property UserDictionary As String
+    End Class
+
+End Namespace
+
+Namespace Infragistics.Win.UltraWinTree
+
+    Public Enum NodeStyle
+        [Default] = 0
+        Standard
+        CheckBox
+        CheckBoxTriState
+        OptionButton
+        Synchronized
+    End Enum
+
+    Partial Public Class Override
+        Public Property NodeStyle As NodeStyle
+    End Class
+
+    Public Class InitializeDataNodeEventArgs
+        Inherits EventArgs
+        Public Sub New(node As UltraTreeNode, reInitialize As Boolean)
+            Me.Node = node
+            Me.Reinitialize = reInitialize
+        End Sub
+        Public ReadOnly Property Node As UltraTreeNode
+        Public ReadOnly Property Reinitialize As Boolean
+    End Class
+
+    Public Class BeforeCheckEventArgs
+        Inherits CancelEventArgs
+        Public Sub New(node As UltraTreeNode, newValue As CheckState)
+            Me.TreeNode = node
+            Me.NewValue = newValue
+        End Sub
+        Public ReadOnly Property TreeNode As UltraTreeNode
+        Public ReadOnly Property NewValue As CheckState
+    End Class
+
+    Partial Public Class UltraTree
+        Public Event InitializeDataNode As EventHandler(Of InitializeDataNodeEventArgs)
+        Public Shadows Event BeforeCheck As EventHandler(Of BeforeCheckEventArgs)
+        ''' <summary>Raises BeforeCheck with the library's arguments; a cancel keeps the node's old state.</summary>
+        Protected Overrides Sub OnBeforeCheck(e As TreeViewCancelEventArgs)
+            Dim node = TryCast(e.Node, UltraTreeNode)
+            If node IsNot Nothing Then
+                Dim args As New BeforeCheckEventArgs(node, If(e.Node.Checked, CheckState.Unchecked, CheckState.Checked))
+                RaiseEvent BeforeCheck(Me, args)
+                e.Cancel = args.Cancel
+            End If
+            MyBase.OnBeforeCheck(e)
+        End Sub
+        Friend Sub RaiseInitializeDataNode(node As UltraTreeNode)
+            RaiseEvent InitializeDataNode(Me, New InitializeDataNodeEventArgs(node, False))
+        End Sub
+    End Class
+
+End Namespace
+
+Namespace Infragistics.Win.UltraWinToolbars
+
+    Partial Public Class AppearancesHolder
+        Public Property AppearanceOnRibbonGroup As New Appearance()
+        Public Property AppearanceOnToolbar As New Appearance()
+        Public Property AppearanceOnMenu As New Appearance()
+    End Class
+
+    Partial Public Class SharedProps
+        Public Property MinWidth As Integer
+    End Class
+
+    Partial Public Class ToolInstanceProps
+        Public Property Spring As DefaultableBoolean
+    End Class
+
+    Partial Public Class ControlContainerTool
+        Public Property VerticalDisplayStyle As VerticalDisplayStyle
+    End Class
+
+    Partial Public Class UltraToolbarsManager
+        Private m_UpdateDepth As Integer
+        ''' <summary>The key its saved layout is stored under; the stand-in saves none.</summary>
+        Public Property SettingsKey As String
+        Public Property SaveSettingsFormat As SaveSettingsFormat
+        Public Property Appearance As New Appearance()
+        ''' <summary>Hides the toolbars (the ribbon stays as it is).</summary>
+        Public Property HideToolbars As Boolean
+        ''' <summary>Whether the tools take clicks.</summary>
+        Public Property Enabled As Boolean
+            Get
+                Return m_Strip Is Nothing OrElse m_Strip.Enabled
+            End Get
+            Set(value As Boolean)
+                If m_Strip IsNot Nothing Then m_Strip.Enabled = value
+            End Set
+        End Property
+        ''' <summary>Holds back repainting while many tools change.</summary>
+        Public Sub BeginUpdate()
+            m_UpdateDepth += 1
+            If m_UpdateDepth = 1 AndAlso m_Strip IsNot Nothing Then m_Strip.SuspendLayout()
+        End Sub
+        Public Sub EndUpdate()
+            If m_UpdateDepth = 0 Then Return
+            m_UpdateDepth -= 1
+            If m_UpdateDepth = 0 AndAlso m_Strip IsNot Nothing Then m_Strip.ResumeLayout()
+        End Sub
+    End Class
+
+End Namespace
+
+Namespace Infragistics.Win.UltraWinExplorerBar
+
+    Public Enum UltraExplorerBarViewStyle
+        [Default] = 0
+        Office2000
+        Office2003
+        Office2007
+        XP
+        VisualStudio2005
+    End Enum
+
+    Public Enum ItemDragStyle
+        [Default] = 0
+        None
+        WithinGroup
+        WithinExplorerBar
+        Anywhere
+    End Enum
+
+    Public Enum AnimationSpeed
+        [Default] = 0
+        None
+        Slow
+        Medium
+        Fast
+    End Enum
+
+    Public Enum ItemHotTrackStyle
+        [Default] = 0
+        None
+        HighlightEntireItem
+        HighlightImage
+        HighlightText
+    End Enum
+
+    Partial Public Class ItemSettings
+        Public Property AppearancesLarge As New ItemAppearances()
+        Public Property Enabled As DefaultableBoolean
+        Public Property HotTrackStyle As ItemHotTrackStyle
+        Public Property AllowDragCopy As ItemDragStyle
+        Public Property AllowDragMove As ItemDragStyle
+        Public Property AllowEdit As DefaultableBoolean
+    End Class
+
+    Public Class GroupSettings
+        Public Property AllowDrag As DefaultableBoolean
+        Public Property AllowEdit As DefaultableBoolean
+        Public Property AllowItemDrop As DefaultableBoolean
+        Public Property AllowItemUncheck As DefaultableBoolean
+        Public Property HotTracking As DefaultableBoolean
+        Public Property AppearancesLarge As New ItemAppearances()
+        Public Property AppearancesSmall As New ItemAppearances()
+    End Class
+
+    Partial Public Class UltraExplorerBarGroup
+        Public Property Settings As New GroupSettings()
+    End Class
+
+    Partial Public Class UltraExplorerBarGroupsCollection
+        Public Function Exists(key As String) As Boolean
+            Return Item(key) IsNot Nothing
+        End Function
+    End Class
+
+    Partial Public Class UltraExplorerBarItemsCollection
+        Public Function Exists(key As String) As Boolean
+            Return Item(key) IsNot Nothing
+        End Function
+    End Class
+
+    Partial Public Class UltraExplorerBar
+        Public Property ItemSettings As New ItemSettings()
+        Public Property GroupSettings As New GroupSettings()
+        Public Property ViewStyle As UltraExplorerBarViewStyle
+        Public Property AnimationSpeed As AnimationSpeed
+        Public Shadows Property BorderStyle As UIElementBorderStyle
+        Public Property NavigationOverflowButtonAreaAppearance As New Appearance()
+    End Class
+
+End Namespace

@@ -211,4 +211,162 @@ Namespace Infragistics.Win.UltraWinGrid
         Public Event ItemNotInList As EventHandler
     End Class
 
+    Public Enum ChildRow
+        First
+        Last
+    End Enum
+
+    Partial Public Class UltraGridColumn
+        Public Property InvalidValueBehavior As InvalidValueBehavior
+    End Class
+
+    Partial Public Class ColumnsCollection
+        ''' <summary>Adds a column of the given key at the given place.</summary>
+        Public Overloads Function Insert(index As Integer, key As String) As UltraGridColumn
+            If Contains(key) Then Return Me(key)
+            Dim c As New UltraGridColumn(key)
+            MyBase.Insert(index, c)
+            Return c
+        End Function
+    End Class
+
+    ''' <summary>A group of columns under one shared header.</summary>
+    Public Class UltraGridGroup
+        Public Sub New()
+        End Sub
+        Public Sub New(key As String, id As Integer)
+            Me.Key = key
+            Me.Header.Caption = key
+        End Sub
+        Public Property Key As String
+        Public ReadOnly Property Header As New HeaderBase()
+        Public Property Hidden As Boolean
+    End Class
+
+    Public Class GroupsCollection
+        Inherits System.Collections.ObjectModel.Collection(Of UltraGridGroup)
+        Public Sub AddRange(groups As UltraGridGroup())
+            For Each g In groups
+                Add(g)
+            Next
+        End Sub
+        Public Overloads Function Add(key As String) As UltraGridGroup
+            Dim g As New UltraGridGroup(key, Count)
+            Add(g)
+            Return g
+        End Function
+    End Class
+
+    Partial Public Class UltraGridBand
+        Public ReadOnly Property Groups As New GroupsCollection()
+    End Class
+
+    Partial Public Class UltraGridRow
+        ''' <summary>The row's first or last child row; the stand-in's rows have none, so Nothing.</summary>
+        Public Function GetChild(which As ChildRow) As UltraGridRow
+            Return Nothing
+        End Function
+    End Class
+
+    ''' <summary>A group-by row: the rows of one value of the grouped column.</summary>
+    Public Class UltraGridGroupByRow
+        Inherits UltraGridRow
+        Friend Sub New(grid As UltraGridBase, band As UltraGridBand, value As Object)
+            MyBase.New(grid, band, value, -1)
+            Me.Value = value
+        End Sub
+        Public ReadOnly Property Value As Object
+        Public ReadOnly Property Rows As New List(Of UltraGridRow)
+    End Class
+
+    Public Class InitializeGroupByRowEventArgs
+        Inherits EventArgs
+        Public Sub New(row As UltraGridGroupByRow)
+            Me.Row = row
+        End Sub
+        Public ReadOnly Property Row As UltraGridGroupByRow
+    End Class
+
+    Public Class FilterRowEventArgs
+        Inherits EventArgs
+        Public Sub New(row As UltraGridRow, rowFilteredOut As Boolean)
+            Me.Row = row
+            Me.RowFilteredOut = rowFilteredOut
+        End Sub
+        Public ReadOnly Property Row As UltraGridRow
+        Public Property RowFilteredOut As Boolean
+    End Class
+
+    Partial Public Class RowsCollection
+        ''' <summary>Moves the row to the given place among the rows.</summary>
+        Public Sub Move(row As UltraGridRow, newIndex As Integer)
+            If Not Items.Contains(row) Then Return
+            Items.Remove(row)
+            newIndex = Math.Max(0, Math.Min(newIndex, Items.Count))
+            Items.Insert(newIndex, row)
+            For i = 0 To Items.Count - 1
+                Items(i).Index = i
+            Next
+            If row.Grid IsNot Nothing Then row.Grid.Invalidate()
+        End Sub
+    End Class
+
+    ''' <summary>The grid's element: one child element a row, each with one child element a visible column's cell.</summary>
+    Public Class GridUIElement
+        Inherits UIElement
+        Private ReadOnly m_Grid As UltraGridBase
+        Friend Sub New(grid As UltraGridBase)
+            MyBase.New(Nothing, grid)
+            m_Grid = grid
+        End Sub
+        Public Overrides ReadOnly Property ChildElements As List(Of UIElement)
+            Get
+                Dim list As New List(Of UIElement)
+                If m_Grid Is Nothing OrElse m_Grid.DisplayLayout.Bands.Count = 0 Then Return list
+                Rect = m_Grid.ClientRectangle
+                Dim band = m_Grid.DisplayLayout.Bands(0)
+                Dim cols = band.Columns.Where(Function(c) Not c.Hidden).OrderBy(Function(c) c.Header.VisiblePosition).ToList()
+                Dim lineHeight = m_Grid.Font.Height + 2
+                Dim colWidth = If(cols.Count = 0, 0, Math.Max(1, (m_Grid.Width - 4) \ cols.Count))
+                Dim y = 2
+                For Each r In m_Grid.Rows
+                    Dim rowElement As New UIElement(Me, r) With {.Rect = New Rectangle(0, y, m_Grid.Width, lineHeight)}
+                    Dim x = 2
+                    For Each c In cols
+                        rowElement.ChildElements.Add(New UIElement(rowElement, r.Cells(c)) With {.Rect = New Rectangle(x, y, colWidth, lineHeight)})
+                        x += colWidth
+                    Next
+                    list.Add(rowElement)
+                    y += lineHeight
+                Next
+                Return list
+            End Get
+        End Property
+    End Class
+
+    Partial Public Class UltraGridLayout
+        ''' <summary>The element of the whole grid, for hit tests (ElementFromPoint).</summary>
+        Public ReadOnly Property UIElement As UIElement
+            Get
+                Return New GridUIElement(Grid)
+            End Get
+        End Property
+    End Class
+
+    Partial Public Class UltraGrid
+        Public Event FilterRow As EventHandler(Of FilterRowEventArgs)
+        Public Event InitializeGroupByRow As EventHandler(Of InitializeGroupByRowEventArgs)
+        ''' <summary>Deletes the selected rows from the data source.</summary>
+        Public Sub DeleteSelectedRows()
+            DeleteSelectedRows(True)
+        End Sub
+        Public Sub DeleteSelectedRows(displayPrompt As Boolean)
+            Dim rows = Selected.Rows.ToArray()
+            For Each r In rows
+                r.Delete(displayPrompt)
+            Next
+            Selected.Rows.Clear()
+        End Sub
+    End Class
+
 End Namespace

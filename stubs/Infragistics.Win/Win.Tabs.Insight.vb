@@ -93,6 +93,11 @@ Namespace Infragistics.Win.UltraWinTabControl
             End Sub
         End Class
 
+        ''' <summary>Adds a tab with no key or text, with its own page.</summary>
+        Public Overloads Function Add() As UltraTab
+            Return Add(CStr(Nothing), "")
+        End Function
+
         Public Shadows Function GetEnumerator() As TabEnumerator
             Return New TabEnumerator(Items)
         End Function

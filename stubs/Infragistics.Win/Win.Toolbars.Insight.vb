@@ -1,7 +1,8 @@
 ' Stand-in for more of Infragistics.Win.UltraWinToolbars of the commercial WinForms control library,
 ' which can't be had: the font list, colour picker, masked edit and control container tools, option
 ' sets (state buttons of which one at a time is checked), context menus of the manager's popup menus
-' and the owner of a tool's collection; members the analysis designer of 046 calls.
+' and the owner of a tool's collection, and the sub-object tag (Infragistics.Shared.SubObjectBase); members
+' the analysis designer of 046 calls.
 
 Imports System.Drawing.Text
 
@@ -106,6 +107,11 @@ Namespace Infragistics.Win.UltraWinToolbars
     Partial Public Class ToolsCollection
         ''' <summary>The tool that holds this collection (a popup menu), or Nothing for the manager's own.</summary>
         Public Property Owner As Object
+
+        ''' <summary>Takes out the tool of this tool's key (a group holds instances of the manager's tools).</summary>
+        Public Sub Remove(tool As ToolBase)
+            Remove(tool.Key)
+        End Sub
     End Class
 
     Partial Public Class ToolBase
@@ -196,6 +202,32 @@ Namespace Infragistics.Win.UltraWinToolbars
                                             If e.Button = MouseButtons.Right AndAlso Tools.Exists(popupMenuKey) Then ShowPopup(popupMenuKey, control)
                                         End Sub
         End Sub
+    End Class
+
+End Namespace
+
+Namespace Infragistics.Shared
+
+    ''' <summary>What the library's sub-objects (a tool's shared properties among them) have in common: a tag of the caller's own.</summary>
+    Public Interface SubObjectBase
+        Property Tag As Object
+    End Interface
+
+End Namespace
+
+Namespace Infragistics.Win.UltraWinToolbars
+
+    Partial Public Class ToolPropsBase
+        Implements Infragistics.Shared.SubObjectBase
+
+        Private Property SubObjectTag As Object Implements Infragistics.Shared.SubObjectBase.Tag
+            Get
+                Return Tag
+            End Get
+            Set(value As Object)
+                Tag = value
+            End Set
+        End Property
     End Class
 
 End Namespace

@@ -149,6 +149,14 @@ Namespace Infragistics.Win.UltraWinTree
 
     Partial Public Class UltraTree
         Public Shadows Event BeforeLabelEdit As EventHandler(Of CancelableNodeEventArgs)
+        ''' <summary>Raised when the user starts dragging the selected nodes (the node dragged is selected first).</summary>
+        Public Event SelectionDragStart As EventHandler
+
+        Protected Overrides Sub OnItemDrag(e As ItemDragEventArgs)
+            MyBase.OnItemDrag(e)
+            If TypeOf e.Item Is UltraTreeNode Then SelectedNode = CType(e.Item, TreeNode)
+            RaiseEvent SelectionDragStart(Me, EventArgs.Empty)
+        End Sub
         Public Shadows Event AfterLabelEdit As EventHandler(Of NodeEventArgs)
 
         Public ReadOnly Property ColumnSettings As New UltraTreeColumnSettings()
