@@ -10,37 +10,11 @@ Imports Zendevio.DataProxy
 ''' Imports pupils. Key stages, year groups and pupil-only groups named in each row are created when
 ''' not found.
 ''' </summary>
-Public Class DataImportPupil
-    Private m_ConnectionKey As ConnectionContext
+Partial Public Class DataImportPupil
     Private datatable As DataTable
     Private processProgressReporter As CoreV4.ProcessProgessReporter
     Private Validationdata As DataImportValidationResult
     Private updateContext As UpdateContext
-    Private DataImportCommon As DataImportCommon
-    Public Sub New(ByVal ConnectionKey As ConnectionContext)
-        m_ConnectionKey = ConnectionKey
-        DataImportCommon = New DataImportCommon(ConnectionKey, ImportType.PupilOnly)
-    End Sub
-
-    Public Sub AddPupilImportFields(ByVal ImportType As DataImportCommon.ImportType, ByVal importFields As List(Of DataImportField))
-        With importFields
-            .Add(New DataImportField(ImportType, "tblKeyStage", "Description", "KeyStageDescription", GetType(System.String), False, Nothing, False, 30, , True))
-            .Add(New DataImportField(ImportType, "tblYearGroup", "Description", "YearGroupDescription", GetType(System.String), False, Nothing, False, 30, , True))
-            .Add(New DataImportField(ImportType, "tblPupilOnlyGroup", "Description", "PupilOnlyGroupDescription", GetType(System.String), False, Nothing, False, 50, , True))
-            .Add(New DataImportField(ImportType, "tblPupilOnlyGroup", "Notes", "PupilOnlyGroupNotes", GetType(System.String), False, Nothing, False, 100, , True))
-            .Add(New DataImportField(ImportType, "tblPupil", "SurName", "PupilSurName", GetType(System.String), True, , , 30, , True))
-            .Add(New DataImportField(ImportType, "tblPupil", "FirstName", "PupilFirstName", GetType(System.String), True, , , 30, , True))
-            .Add(New DataImportField(ImportType, "tblPupil", "RegistrationClass", "PupilRegistrationClass", GetType(System.String), False, "", , 5, , True))
-            .Add(New DataImportField(ImportType, "tblPupil", "RegistrationToIgnore", "PupilRegisterClassNotActive", GetType(System.Boolean), False, 0))
-            .Add(New DataImportField(ImportType, "tblPupil", "UPN", "PupilUPN", GetType(System.String), False, "-", , 13, , True))
-            .Add(New DataImportField(ImportType, "tblPupil", "OtherNames", "PupilOtherNames", GetType(System.String), False, "-", , 30))
-            .Add(New DataImportField(ImportType, "tblPupil", "Gender", "PupilGender", GetType(System.String), False, "-", , 1))
-            .Add(New DataImportField(ImportType, "tblPupil", "MoreInfo", "PupilMoreInfo", GetType(System.String), False, "-", , 30))
-            .Add(New DataImportField(ImportType, "tblPupil", "RegistrationNumber", "PupilRegistrationNumber", GetType(System.String), False, "-", , 20))
-            .Add(New DataImportField(ImportType, "tblPupil", "AdmissionNumber", "PupilAdmissionNumber", GetType(System.String), False, "-", , 20))
-        End With
-
-    End Sub
 
     ''' <summary>
     ''' Surname and first name are required. Messages give a 1-based row and column.

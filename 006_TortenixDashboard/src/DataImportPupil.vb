@@ -4,7 +4,7 @@ Imports Tortenix.DataObject
 ''' Defines the pupil import fields, validates pupil rows from a worksheet, and saves new pupils
 ''' together with their contacts and parents.
 ''' </summary>
-Public Class DataImportPupil
+Partial Public Class DataImportPupil
 
     Private m_ConnectionKey As ConnectionContext
     Private DataImportCommon As DataImportCommon

@@ -14,7 +14,7 @@ Partial Public Class PluginDefinition
                 Return ParameterEducation.tblParameterEducation(ConnectionKey).UseApplications
             Case "Area"
                 ' The Zendevio product always shows Area and ignores the UseArea setting.
-                If CurrentCustomer.ProductId = TortenixProductID.Zendevio Then
+                If Common.CurrentCustomer.ProductId = TortenixProductID.Zendevio Then
                     Return True
                 Else
                     Return ParameterEducation.tblParameterEducation(ConnectionKey).UseArea
@@ -29,11 +29,11 @@ Partial Public Class PluginDefinition
 
             ' The three pupil report functions follow the customer's licence, not a setting.
             Case "PupilReportReview"
-                Return CurrentCustomer.ReportMasterLicence
+                Return Common.CurrentCustomer.ReportMasterLicence
             Case "PupilReports"
-                Return CurrentCustomer.ReportMasterLicence
+                Return Common.CurrentCustomer.ReportMasterLicence
             Case "PrintPupilReportReview"
-                Return CurrentCustomer.ReportMasterLicence
+                Return Common.CurrentCustomer.ReportMasterLicence
 
             Case "AllocHour"
                 Return ParameterEducation.tblParameterEducation(ConnectionKey).UseAllocHour

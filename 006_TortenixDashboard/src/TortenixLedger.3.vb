@@ -2,7 +2,6 @@ Partial Public Class TortenixLedger
     Inherits System.Windows.Forms.UserControl
 
     Private Property Allocated As Double
-    Public Property AllocationType As Byte
 
     Public Function CalculateBalances() As LedgerBalances
         Dim balances As LedgerBalances = New LedgerBalances

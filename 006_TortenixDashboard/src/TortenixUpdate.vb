@@ -168,7 +168,7 @@ Public Class TortenixUpdate
                     AllowAutoUpdateToOccur = True
                 End Try
 
-                If Not AllowAutoUpdateToOccur OrElse CurrentCustomer.DisableAutoUpdate Then
+                If Not AllowAutoUpdateToOccur OrElse Common.CurrentCustomer.DisableAutoUpdate Then
                     If Not RunningInBackground Then DisplayNotifyBalloon(RunningInBackground, "Tortenix Configuration Manager", "Automatic Updates are Disabled", BalloonMessageType.Info)
                     Exit Sub
                 End If
@@ -1212,7 +1212,7 @@ Public Class TortenixUpdate
     End Function
 
     Private Sub NotifyIcon_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles NotifyIcon.MouseDown
-        If Not CurrentCustomer Is Nothing AndAlso CurrentCustomer.UpdateType = "N" Then
+        If Not Common.CurrentCustomer Is Nothing AndAlso Common.CurrentCustomer.UpdateType = "N" Then
             Me.NotifyIcon.ContextMenu.MenuItems(0).Visible = False
             Me.NotifyIcon.ContextMenu.MenuItems(1).Visible = False
         Else

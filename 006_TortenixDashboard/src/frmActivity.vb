@@ -23,8 +23,8 @@ Partial Public Class frmActivity
         AddHandler Me.cbxLedgerCode.ValueChanged, AddressOf FormDataChanged
         AddHandler Me.cbxDiscipline.ValueChanged, AddressOf FormDataChanged
 
-        Me.AddPrintMenuItem("PrintActivityAnalysis", "Print Activity Analysis", "Print an Activity Analysis for the currently selected Activity", "Print", AddressOf Me.getReportParameters, True)
-        Me.AddPrintMenuItem("PrintWaitingList", "Print Waiting List", "Print a Waiting List for the currently selected Activity", "Print", AddressOf Me.getReportParameters, True)
+        Me.AddPrintMenuItem("PrintActivityAnalysis", "Print Activity Analysis", "Print an Activity Analysis for the currently selected Activity", "Print", New dgetReportParameters(AddressOf Me.getReportParameters), True)
+        Me.AddPrintMenuItem("PrintWaitingList", "Print Waiting List", "Print a Waiting List for the currently selected Activity", "Print", New dgetReportParameters(AddressOf Me.getReportParameters), True)
         ComboLookup.LookupLedgerCode(Me.cbxLedgerCode)
         ComboLookup.LookupReportDiscipline(Me.cbxDiscipline)
 
@@ -37,7 +37,7 @@ Partial Public Class frmActivity
             Me.lblLedgerCode.Visible = False
         End If
 
-        If CurrentCustomer.ReportMasterLicence = False Then
+        If Common.CurrentCustomer.ReportMasterLicence = False Then
             Me.cbxDiscipline.Visible = False
             Me.lblDiscipline.Visible = False
         End If

@@ -55,7 +55,7 @@ Public Class frmActivityClassification
                 Me.PadlockExtender1.SetEnablePadlock(Me.txtActivityClassificationDsc, EnableType.ReadOnly)
                 Me.Exists = True
             Catch ex As Exception
-                CoreFunctions.ShowErrorMessage(ex.Message, "Activity Classification")
+                CoreV4.CoreFunctions.ShowErrorMessage(ex.Message, "Activity Classification")
                 ' This leaves Populate returning Guid.Empty and skips DisplayData.
                 Exit Function
             End Try
@@ -122,7 +122,7 @@ Public Class frmActivityClassification
             Modified = False
             UpdateOK = True
         Catch ex As Exception
-            CoreFunctions.ShowErrorMessage(ex.Message, "Update Error")
+            CoreV4.CoreFunctions.ShowErrorMessage(ex.Message, "Update Error")
             UpdateOK = False
         End Try
     End Function

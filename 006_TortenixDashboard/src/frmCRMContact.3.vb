@@ -429,7 +429,7 @@ Partial Public Class frmCRMContact
             Case "Correspondence"
                 ' Correspondence is loaded only the first time its tab is selected.
                 If CorrespondenceLoaded = False Then
-                    TortenixContactActivity1.Display(m_FunctionKey, m_tblContact.ContactID, AddressOf ShowPopupMenu)
+                    TortenixContactActivity1.Display(m_FunctionKey, m_tblContact.ContactID, New dShowPopupMenu(AddressOf ShowPopupMenu))
                     CorrespondenceLoaded = True
                 End If
                 ShowRibbonTab("Correspondence", True)

@@ -153,7 +153,7 @@ Partial Public Class frmCRMContact
         ' The parent card is opened by ContactID only, so unsaved edits here would not be shown
         ' there. Declining the save leaves this card as it is.
         If Modified = True Then
-            bSave = CoreFunctions.Question("You need to save the Contact before you can view the Parent Contact Record Card. Would you like to save?", "Contact")
+            bSave = CoreV4.CoreFunctions.Question("You need to save the Contact before you can view the Parent Contact Record Card. Would you like to save?", "Contact")
             If bSave = True Then
                 UpdateData()
                 UpdateOK()
@@ -180,7 +180,7 @@ Partial Public Class frmCRMContact
         ' Same save-first rule as the parent grid, because the child card is also opened by
         ' ContactID only.
         If Modified = True Then
-            bSave = CoreFunctions.Question("You need to save the Contact before you can view the Child Contact Record Card. Would you like to save?", "Contact")
+            bSave = CoreV4.CoreFunctions.Question("You need to save the Contact before you can view the Child Contact Record Card. Would you like to save?", "Contact")
             If bSave = True Then
                 UpdateData()
                 UpdateOK()
@@ -208,7 +208,7 @@ Partial Public Class frmCRMContact
 
         '  Save first if contact in edit mode
         If Modified = True Then
-            bSave = CoreFunctions.Question("You need to save the Contact before you can view the " & sContactCategory & "'s Record Card. Would you like to save?", "Contact")
+            bSave = CoreV4.CoreFunctions.Question("You need to save the Contact before you can view the " & sContactCategory & "'s Record Card. Would you like to save?", "Contact")
             If bSave = True Then
                 UpdateData()
                 UpdateOK()
@@ -351,7 +351,7 @@ Partial Public Class frmCRMContact
 
         '  Save first if contact in edit mode
         If Modified = True Then
-            bSave = CoreFunctions.Question("You need to save the Contact before you can view the " & sContactCategory & "'s Record Card. Would you like to save?", "Contact")
+            bSave = CoreV4.CoreFunctions.Question("You need to save the Contact before you can view the " & sContactCategory & "'s Record Card. Would you like to save?", "Contact")
             If bSave = True Then
                 UpdateData()
                 UpdateOK()

@@ -311,7 +311,7 @@ Partial Friend Class frmConsole
                     If BackgroundProcess = enumBackgroundProcess.StopRequested Then Exit Sub
                     ' With UpdateType "N" no update starts, yet the counter still resets below, so
                     ' the cycle repeats.
-                    If CurrentCustomer.UpdateType <> "N" Then
+                    If Common.CurrentCustomer.UpdateType <> "N" Then
                         TortenixUpdateInstance.StartUpdate(True)
                     End If
                     ' After this reset the Mod 10 tests below see 0, and 0 Mod 10 = 0, so the user

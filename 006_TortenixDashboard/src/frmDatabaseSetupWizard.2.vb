@@ -54,8 +54,8 @@ Partial Public Class frmDatabaseSetupWizard
                 chkDrama.Checked = False
         End Select
 
-        Me.txtBusinessName.Text = CurrentCustomer.CustomerName
-        Me.txtEMailAddress.Text = CurrentCustomer.EmailAddress
+        Me.txtBusinessName.Text = Common.CurrentCustomer.CustomerName
+        Me.txtEMailAddress.Text = Common.CurrentCustomer.EmailAddress
 
         ' Built with the key set in SetFunctionKey.
         UpdateContext = New Tortenix.DataObject.UpdateContext(Nothing, m_FunctionKey)

@@ -28,7 +28,7 @@ Public Class frmEnableBatchLiveAccess
 
             ' Get SMTP Settings. Local and services
             If Common.curSMTPSettings.GetSettings() = False Then
-                CoreFunctions.ShowMessage("Please define you SMTP Email Configuration before using this feature", "Enable live access")
+                CoreV4.CoreFunctions.ShowMessage("Please define you SMTP Email Configuration before using this feature", "Enable live access")
                 Return False
             End If
 
@@ -54,7 +54,7 @@ Public Class frmEnableBatchLiveAccess
             If uncontacted.Count < 1 Then
                 StopCircle()
                 ProgressComplete("Process Complete")
-                CoreFunctions.ShowMessage("Process Complete." + Environment.NewLine + Environment.NewLine + "There were no relevant, unregistered Teachers found.", "Status")
+                CoreV4.CoreFunctions.ShowMessage("Process Complete." + Environment.NewLine + Environment.NewLine + "There were no relevant, unregistered Teachers found.", "Status")
                 Return True
             End If
 
@@ -72,7 +72,7 @@ Public Class frmEnableBatchLiveAccess
             If uncontacted.Count < 1 Then
                 StopCircle()
                 ProgressComplete("Process Complete")
-                CoreFunctions.ShowMessage("Process Complete." + Environment.NewLine + Environment.NewLine + "There were no relevant, unregistered Parents found.", "Status")
+                CoreV4.CoreFunctions.ShowMessage("Process Complete." + Environment.NewLine + Environment.NewLine + "There were no relevant, unregistered Parents found.", "Status")
                 Return True
             End If
 
@@ -96,11 +96,11 @@ Public Class frmEnableBatchLiveAccess
         If Results("AmountProcessed") <> 0 OrElse Results("AmountProcessed") > -1 Then
             If Results("AmountSuccessfullyProcessed") <> 0 OrElse Results("AmountSuccessfullyProcessed") > -1 Then
                 If Results("AmountProcessed") = 0 Then
-                    CoreFunctions.ShowMessage("Process Complete." + Environment.NewLine + Environment.NewLine + "There were no relevant, unregistered Contacts found.", "Status")
+                    CoreV4.CoreFunctions.ShowMessage("Process Complete." + Environment.NewLine + Environment.NewLine + "There were no relevant, unregistered Contacts found.", "Status")
                 ElseIf Results("AmountProcessed") = Results("AmountSuccessfullyProcessed") Then
-                    CoreFunctions.ShowMessage("Process Complete." + Environment.NewLine + Environment.NewLine + Results("AmountSuccessfullyProcessed").ToString() + "/" + Results("AmountProcessed").ToString() + " live access emails were sent successfully.", "Status")
+                    CoreV4.CoreFunctions.ShowMessage("Process Complete." + Environment.NewLine + Environment.NewLine + Results("AmountSuccessfullyProcessed").ToString() + "/" + Results("AmountProcessed").ToString() + " live access emails were sent successfully.", "Status")
                 Else
-                    CoreFunctions.ShowMessage("Process Complete." + Environment.NewLine + Environment.NewLine + Results("AmountSuccessfullyProcessed").ToString() + "/" + Results("AmountProcessed").ToString() + " live access emails were sent successfully." + Environment.NewLine + Environment.NewLine + "Please feel free to run this process again in order to attempt to resend the failed emails. Live access invitation emails will not be resent to any users who have successfully received a live access invitation email within the last three days.", "Status")
+                    CoreV4.CoreFunctions.ShowMessage("Process Complete." + Environment.NewLine + Environment.NewLine + Results("AmountSuccessfullyProcessed").ToString() + "/" + Results("AmountProcessed").ToString() + " live access emails were sent successfully." + Environment.NewLine + Environment.NewLine + "Please feel free to run this process again in order to attempt to resend the failed emails. Live access invitation emails will not be resent to any users who have successfully received a live access invitation email within the last three days.", "Status")
                 End If
             End If
         End If
@@ -126,7 +126,7 @@ Public Class frmEnableBatchLiveAccess
         Dim Reply As ServerObjectReplyContext(Of Dictionary(Of String, Integer)) = Await SendLiveAccessEmails(ContactList, TortenixProductID.TortenixSchool, ContactActivityTypeEnum.LiveAccess)
 
         If Not Reply.Success Then
-            CoreFunctions.ShowMessage(Reply.ErrorContext.Message, "Process Contacts")
+            CoreV4.CoreFunctions.ShowMessage(Reply.ErrorContext.Message, "Process Contacts")
         Else
             DisplayResults(Reply.ReplyObject)
         End If
@@ -138,7 +138,7 @@ Public Class frmEnableBatchLiveAccess
         Dim Reply As ServerObjectReplyContext(Of Dictionary(Of String, Integer)) = Await SendLiveAccessEmails(ContactList, TortenixProductID.TortenixEmployee, ContactActivityTypeEnum.LiveAccessEmployee)
 
         If Not Reply.Success Then
-            CoreFunctions.ShowMessage(Reply.ErrorContext.Message, "Process Contacts")
+            CoreV4.CoreFunctions.ShowMessage(Reply.ErrorContext.Message, "Process Contacts")
         Else
             DisplayResults(Reply.ReplyObject)
         End If
@@ -191,7 +191,7 @@ Public Class frmEnableBatchLiveAccess
             Else
 
                 ' Generate password
-                ZendevioContactNewPassword = CoreFunctions.GeneratePassword(8)
+                ZendevioContactNewPassword = CoreV4.CoreFunctions.GeneratePassword(8)
 
                 ' Create User
                 Dim NewUser As New ZendevioContactModel()

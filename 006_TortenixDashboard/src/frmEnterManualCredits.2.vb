@@ -432,7 +432,7 @@ Partial Public Class frmEnterManualCredits
                 tblDebtor = dbServ.GetDebtorByAccountNo(txtAccountNo.Text)
             End Using
             If tblDebtor Is Nothing Then
-                CoreFunctions.ShowErrorMessage("This Account cannot be found", "Read Account No")
+                CoreV4.CoreFunctions.ShowErrorMessage("This Account cannot be found", "Read Account No")
             Else
                 tblDLCredit.Debtor = tblDebtor.Debtor
                 txtPayerName.Text = tblDebtor.tblContactByDebtor.Title & " " & tblDebtor.tblContactByDebtor.FirstName & " " & tblDebtor.tblContactByDebtor.LastName
@@ -459,7 +459,7 @@ Partial Public Class frmEnterManualCredits
                 optAccountType.Value = "P"
             End If
         Catch ex As Exception
-            CoreFunctions.ShowErrorMessage("Please enter a valid account number", "Read Account No")
+            CoreV4.CoreFunctions.ShowErrorMessage("Please enter a valid account number", "Read Account No")
         End Try
 
     End Sub

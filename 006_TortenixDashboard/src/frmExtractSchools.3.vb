@@ -9,7 +9,6 @@ Partial Public Class frmExtractSchools
     Inherits Tortenix.CoreV4.frmBase
     Implements Tortenix.CoreV4.IExtract
 
-    Private WithEvents DynamicMenuItem As CoreV4.DynamicMenuItem
 
 #Region "SQL Routine"
     ''' <summary>

@@ -145,7 +145,7 @@ Partial Public Class frmExtractTeacher
         If validateExtractParameters() = False Then Exit Sub
         SQL = GetSQL()
         If SQL = "" Then
-            CoreFunctions.ShowErrorMessage("Please select valid options before running this extract", "Teacher Extract")
+            CoreV4.CoreFunctions.ShowErrorMessage("Please select valid options before running this extract", "Teacher Extract")
             Exit Sub
         End If
 
@@ -185,7 +185,7 @@ Partial Public Class frmExtractTeacher
             ' A result with no tables is treated as failure, and the message filled in by
             ' ExecuteSelectQuery is shown.
             If ds.Tables.Count = 0 Then
-                CoreFunctions.ShowMessage("Extract Failed to Complete with message - " & errmsg, "Extract Teachers")
+                CoreV4.CoreFunctions.ShowMessage("Extract Failed to Complete with message - " & errmsg, "Extract Teachers")
             Else
 
                 Dim tces As New Nullable(Of Integer)
@@ -215,7 +215,7 @@ Partial Public Class frmExtractTeacher
                 Dim errmsg As String = ""
                 Dim ds As DataSet = sf.ExecuteSelectQuery(sqlc, errmsg)  'Need to talk to someone about making extracts more efficent
                 If ds.Tables.Count = 0 Then
-                    CoreFunctions.ShowMessage("Extract Failed to Complete with message - " & errmsg, "Extract Teachers")
+                    CoreV4.CoreFunctions.ShowMessage("Extract Failed to Complete with message - " & errmsg, "Extract Teachers")
                 Else
 
                     Dim tces As New Nullable(Of Integer)
@@ -275,13 +275,13 @@ Partial Public Class frmExtractTeacher
                     ' On the Insight path, a False result shows a generic error and stops. The
                     ' menu item path also passes the form caption and the user's details.
                     If As3.Display(Me.MenuCaption, SQL, DynamicMenuItem, pdi) = False Then
-                        CoreFunctions.ShowErrorMessage("There is a problem performing this action", "Open Insight")
+                        CoreV4.CoreFunctions.ShowErrorMessage("There is a problem performing this action", "Open Insight")
                         Exit Sub
                     End If
                 Else
                     Dim ci As List(Of CommunicationInfo) = PluginDefinition.GetCommunicationInfo("tblTeacher")
                     If As3.Display(SQL, ci(0), TortenixInsightOption) = False Then
-                        CoreFunctions.ShowErrorMessage("There is a problem performing this action", "Open Insight")
+                        CoreV4.CoreFunctions.ShowErrorMessage("There is a problem performing this action", "Open Insight")
                         Exit Sub
                     End If
 

@@ -5,7 +5,6 @@ Partial Public Class frmExtractTeacher
     Inherits Tortenix.CoreV4.frmBase
     Implements Tortenix.CoreV4.IExtract
 
-    Private Property DynamicMenuItem As DynamicMenuItem
 
     Private Sub updateGroupDateRangeText()
         If rdoGroupNotAttend.Checked = True Then

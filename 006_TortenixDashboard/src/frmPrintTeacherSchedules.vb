@@ -96,22 +96,22 @@ Public Class frmPrintTeacherSchedules
         ' All selection checks run before Reports.Clear, so a rejected attempt leaves the previous
         ' report list as it was. Only the first failing check shows a message.
         If chkArea.Checked AndAlso cbxArea.Value Is Nothing Then
-            CoreFunctions.ShowErrorMessage("Please select an area", "Print Teacher Schedules")
+            CoreV4.CoreFunctions.ShowErrorMessage("Please select an area", "Print Teacher Schedules")
             Exit Sub
         End If
 
         If chkFaculty.Checked AndAlso cbxFaculty.Value Is Nothing Then
-            CoreFunctions.ShowErrorMessage("Please select a faculty", "Print Teacher Schedules")
+            CoreV4.CoreFunctions.ShowErrorMessage("Please select a faculty", "Print Teacher Schedules")
             Exit Sub
         End If
 
         If chkDepartment.Checked AndAlso cbxDepartment.Value Is Nothing Then
-            CoreFunctions.ShowErrorMessage("Please select a department", "Print Teacher Schedules")
+            CoreV4.CoreFunctions.ShowErrorMessage("Please select a department", "Print Teacher Schedules")
             Exit Sub
         End If
 
         If chkTeacher.Checked AndAlso cbxTeacher.Value Is Nothing Then
-            CoreFunctions.ShowErrorMessage("Please select a teacher", "Print Teacher Schedules")
+            CoreV4.CoreFunctions.ShowErrorMessage("Please select a teacher", "Print Teacher Schedules")
             Exit Sub
         End If
 

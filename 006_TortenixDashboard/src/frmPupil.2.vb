@@ -303,7 +303,7 @@ Partial Public Class frmPupil
             CorrespondenceLoaded = False
             ReportsLoaded = False
             If Me.TabControl1.Tabs("Tuition").Selected Then
-                TortenixPupilTuition1.Display(m_FunctionKey, tblPupil, AddressOf ModifiedCallBack, AddressOf ShowPopupMenu)
+                TortenixPupilTuition1.Display(m_FunctionKey, tblPupil, New dModifiedCallBack(AddressOf ModifiedCallBack), New dShowPopupMenu(AddressOf ShowPopupMenu))
                 TuitionLoaded = True
             End If
 
@@ -313,19 +313,19 @@ Partial Public Class frmPupil
             End If
 
             If Me.TabControl1.Tabs("Application").Selected Then
-                TortenixPupilApplication1.Display(m_FunctionKey, ID, AddressOf ModifiedCallBack)
+                TortenixPupilApplication1.Display(m_FunctionKey, ID, New dModifiedCallBack(AddressOf ModifiedCallBack))
                 ApplicationsLoaded = True
             End If
             If Me.TabControl1.Tabs("Subscriptions").Selected Then
-                TortenixPupilSubscription2.Display(ID, AddressOf ShowPopupMenu)
+                TortenixPupilSubscription2.Display(ID, New dShowPopupMenu(AddressOf ShowPopupMenu))
                 SubscriptionsLoaded = True
             End If
             If Me.TabControl1.Tabs("WaitingList").Selected Then
-                TortenixPupilWaitingList2.Display(m_FunctionKey, ID, AddressOf ModifiedCallBack)
+                TortenixPupilWaitingList2.Display(m_FunctionKey, ID, New dModifiedCallBack(AddressOf ModifiedCallBack))
                 WaitingListLoaded = True
             End If
             If Me.TabControl1.Tabs("Groups").Selected Then
-                TortenixPupilGroup2.Display(ID, AddressOf ShowPopupMenu)
+                TortenixPupilGroup2.Display(ID, New dShowPopupMenu(AddressOf ShowPopupMenu))
                 GroupsLoaded = True
             End If
             If Me.TabControl1.Tabs("HireLoan").Selected Then showHireDetails()
@@ -339,11 +339,11 @@ Partial Public Class frmPupil
                 PupilPayersLoaded = True
             End If
             If Me.TabControl1.Tabs("Correspondence").Selected Then
-                TortenixCorrespondence1.Display(m_FunctionKey, ID, AddressOf ShowPopupMenu)
+                TortenixCorrespondence1.Display(m_FunctionKey, ID, New dShowPopupMenu(AddressOf ShowPopupMenu))
                 CorrespondenceLoaded = True
             End If
             If Me.TabControl1.Tabs("Reports").Selected Then
-                TortenixPupilReport1.Display(m_FunctionKey, ID, AddressOf ModifiedCallBack, AddressOf ShowPopupMenu)
+                TortenixPupilReport1.Display(m_FunctionKey, ID, New dModifiedCallBack(AddressOf ModifiedCallBack), New dShowPopupMenu(AddressOf ShowPopupMenu))
                 ReportsLoaded = True
             End If
 

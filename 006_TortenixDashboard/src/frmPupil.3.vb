@@ -13,7 +13,6 @@ Partial Public Class frmPupil
 
 #Region "Form Variables"
 
-    Private Property frmChangeAddress As frmChangeAddress
 
 #End Region
 

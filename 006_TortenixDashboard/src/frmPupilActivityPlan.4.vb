@@ -44,18 +44,18 @@ Partial Public Class frmPupilActivityPlan
         For Each row As UltraGridRow In Me.dgProvision.Rows
             ' A start equal to its end passes. Only a start strictly after the end is rejected.
             If row.Cells("StartDate").Value > row.Cells("EndDate").Value Then
-                CoreFunctions.ShowErrorMessage("Provision start date must be before end date", "Schedule")
+                CoreV4.CoreFunctions.ShowErrorMessage("Provision start date must be before end date", "Schedule")
                 Return False
             End If
             ' Neighbours are taken in grid order, not date order, so rows must already be in date
             ' order. Adjacent provisions may not share a day, because the earlier end must fall
             ' strictly before the later start.
             If row.GetSibling(SiblingRow.Previous) IsNot Nothing AndAlso row.GetSibling(SiblingRow.Previous).Cells("EndDate").Value >= row.Cells("StartDate").Value Then
-                CoreFunctions.ShowErrorMessage("Provision start date must be after previous provision's end date", "Schedule")
+                CoreV4.CoreFunctions.ShowErrorMessage("Provision start date must be after previous provision's end date", "Schedule")
                 Return False
             End If
             If row.GetSibling(SiblingRow.Next) IsNot Nothing AndAlso row.GetSibling(SiblingRow.Next).Cells("StartDate").Value <= row.Cells("EndDate").Value Then
-                CoreFunctions.ShowErrorMessage("Provision end date must be before following provision's start date", "Schedule")
+                CoreV4.CoreFunctions.ShowErrorMessage("Provision end date must be before following provision's start date", "Schedule")
                 Return False
             End If
         Next row
@@ -63,34 +63,34 @@ Partial Public Class frmPupilActivityPlan
         'Check all entries mandatory fields entered 
         If Me.cbxActivity.Value Is Nothing Then
             ' Checks stop at the first failure, so one save shows at most one message.
-            CoreFunctions.ShowErrorMessage("Please select an activity", "Activity Plan")
+            CoreV4.CoreFunctions.ShowErrorMessage("Please select an activity", "Activity Plan")
             Return False
         ElseIf Me.cbxProvisionType.Value Is Nothing Then
-            CoreFunctions.ShowErrorMessage("Please select a provision type", "Activity Plan")
+            CoreV4.CoreFunctions.ShowErrorMessage("Please select a provision type", "Activity Plan")
             Return False
         ElseIf Me.dgProvision.Rows.Count = 0 Then
-            CoreFunctions.ShowErrorMessage("Please enter one or more Provisions", "Activity Plan")
+            CoreV4.CoreFunctions.ShowErrorMessage("Please enter one or more Provisions", "Activity Plan")
             Return False
         ElseIf Me.cbxSubject.Value Is Nothing Then
-            CoreFunctions.ShowErrorMessage("Please select the subject", "Activity Plan")
+            CoreV4.CoreFunctions.ShowErrorMessage("Please select the subject", "Activity Plan")
             Return False
         ElseIf m_PupilId = Nothing Then
-            CoreFunctions.ShowErrorMessage("Please select the pupil", "Activity Plan")
+            CoreV4.CoreFunctions.ShowErrorMessage("Please select the pupil", "Activity Plan")
             Return False
         ElseIf Me.cbxAssessment.Value Is Nothing Then
-            CoreFunctions.ShowErrorMessage("Please select an assessment", "Activity Plan")
+            CoreV4.CoreFunctions.ShowErrorMessage("Please select an assessment", "Activity Plan")
             Return False
         ElseIf Me.chkSubsidy.Checked AndAlso Me.cbxSubsidy.Value Is Nothing Then
-            CoreFunctions.ShowErrorMessage("Please select a subsidy", "Activity Plan")
+            CoreV4.CoreFunctions.ShowErrorMessage("Please select a subsidy", "Activity Plan")
             Return False
         ElseIf Me.chkTuitionRemission.Checked AndAlso Me.cbxTuitionRemission.Value Is Nothing Then
-            CoreFunctions.ShowErrorMessage("Please select a tuition remission", "Activity Plan")
+            CoreV4.CoreFunctions.ShowErrorMessage("Please select a tuition remission", "Activity Plan")
             Return False
         ElseIf Me.chkDirectDebit.Checked AndAlso Me.cbxDirectDebit.Value Is Nothing Then
-            CoreFunctions.ShowErrorMessage("Please select a Direct Debit", "Activity Plan")
+            CoreV4.CoreFunctions.ShowErrorMessage("Please select a Direct Debit", "Activity Plan")
             Return False
         ElseIf m_ownerType = "T" AndAlso Me.ChkCentreRoom.Checked AndAlso Me.cbxCentreRoom.Value Is Nothing Then
-            CoreFunctions.ShowErrorMessage("Please select the Room", "Activity Plan")
+            CoreV4.CoreFunctions.ShowErrorMessage("Please select the Room", "Activity Plan")
             Return False
         ElseIf m_ownerType <> "T" AndAlso Not Me.TortenixVenue1.ValidateVenue Then
             Return False

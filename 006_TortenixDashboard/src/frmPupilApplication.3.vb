@@ -342,6 +342,10 @@ Partial Public Class frmPupilApplication
 
     End Sub
 
+    Private Sub FormDataChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+        Me.Modified = True
+    End Sub
+
     Private Sub AddHandlers()
         ' This guard lets DisplayApplication run more than once without attaching every handler
         ' again, which would make each event fire repeatedly.

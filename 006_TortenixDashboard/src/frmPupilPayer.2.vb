@@ -78,10 +78,10 @@ Partial Public Class frmPupilPayer
         ComboLookup.LookupRemission(cbxResourceHire)
         ComboLookup.LookupRemission(cbxSubscription)
 
-        AddPrintMenuItem("DebtorStatement", "Print Statement", "Print a Statement", "Print", AddressOf getReportParameters, True)
-        AddPrintMenuItem("PayerConfirmation", "Print Payer Confirmation", "Print Payer Confirmation", "Print", AddressOf getReportParameters, True)
+        AddPrintMenuItem("DebtorStatement", "Print Statement", "Print a Statement", "Print", New dgetReportParameters(AddressOf getReportParameters), True)
+        AddPrintMenuItem("PayerConfirmation", "Print Payer Confirmation", "Print Payer Confirmation", "Print", New dgetReportParameters(AddressOf getReportParameters), True)
 
-        AddPrintMenuItem("AccountSummary", "Print Payer Account Summary", "Print Payer Account Summary", "Print", AddressOf getReportParameters, True)
+        AddPrintMenuItem("AccountSummary", "Print Payer Account Summary", "Print Payer Account Summary", "Print", New dgetReportParameters(AddressOf getReportParameters), True)
         ' The account number can be typed in only when the finance parameter allows manual
         ' numbers.
         If ParameterFinance.tblParameterFinance(CoreV4.Common.ConnectionKey).ManualDebtorAccountNo = True Then

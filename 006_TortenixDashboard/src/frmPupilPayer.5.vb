@@ -222,7 +222,7 @@ Partial Public Class frmPupilPayer
                                  127, _
                                  tblDebtor.Debtor, _
                                  tblDebtor.Classification, _
-                                 AddressOf ShowPopupMenu, _
+                                 New dShowPopupMenu(AddressOf ShowPopupMenu), _
                                  ParameterFinance.tblParameterFinance(ConnectionKey).UseDetailedAllocation, _
                                  tblDebtor.DDEnabled)
 
@@ -235,7 +235,7 @@ Partial Public Class frmPupilPayer
 
             TortenixCustomerNotes1.Display(m_FunctionKey, _
                                           tblDebtor.Debtor, _
-                                          AddressOf ShowPopupMenu)
+                                          New dShowPopupMenu(AddressOf ShowPopupMenu))
 
             CustomerNotesLoaded = True
         End If

@@ -205,7 +205,7 @@ Public Class frmRaisePayerInvoice
                                                InstrumentHire, Sponsorship, Subscription, IncludeEvents,
                                                Me.txtInvoiceTitle.Text, PeriodText,
                                                InvoiceSetId,
-                                               AddressOf setProgressMaximum, AddressOf setProgressValue, AddressOf setStatusText)
+                                               New dsetProgressMaximum(AddressOf setProgressMaximum), New dsetProgressValue(AddressOf setProgressValue), New dSetStatusText(AddressOf setStatusText))
         End Using
         Me.Cursor = Cursors.Default
 

@@ -216,4 +216,6 @@ Partial Public Class frmRecordCardBase
     Protected Delegate Sub dDisplayActionInProgress(ByVal value As String)
 
     Protected Delegate Function dgetReportParameters(ByVal FunctionKey As String, ByVal Arguments As List(Of Object)) As Boolean
+    Protected Delegate Sub dShowPopupMenu(ByVal Key As String)
+    Protected Delegate Sub dModifiedCallBack()
 End Class

@@ -26,7 +26,7 @@ Partial Public Class frmRecordCardBase
                 If CancelUpdate = True Then
                     Return False
                 End If
-                Select Case CoreFunctions.Question("Save Changes", "Save Changes", True)
+                Select Case CoreV4.CoreFunctions.Question("Save Changes", "Save Changes", True)
                     Case DialogResult.Yes
                         'If focus moves out of ctl, call update routine
                         UpdateData()
@@ -363,7 +363,7 @@ Partial Public Class frmRecordCardBase
 
                 ' Word menus are skipped when no Word version is detected, even if Word templates
                 ' were found.
-                If CoreFunctions.GetWordVersion <> CoreEnums.OfficeVersionType.NONE Then
+                If CoreV4.CoreFunctions.GetWordVersion <> CoreEnums.OfficeVersionType.NONE Then
                     'build up full list of word documents, including common documents
                     BuildWordMenus(ComInfoList, iDocCount, liAllDocumentsWordList, liCommonDocumentsWordList, ExtractSingleDesc, ExtractPluralDesc)
                 End If

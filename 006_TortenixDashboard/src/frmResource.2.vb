@@ -52,7 +52,7 @@ Partial Public Class frmResource
         vlHireType.ValueListItems.Add("S", "School")
 
         'Add Hire Agreement Printing Function to List
-        AddPrintMenuItem("HireAgreement", "Print Hire Agreement", "Print a Hire Agreement Document for the currently selected Hire", "Print", AddressOf getReportParameters, True)
+        AddPrintMenuItem("HireAgreement", "Print Hire Agreement", "Print a Hire Agreement Document for the currently selected Hire", "Print", New dgetReportParameters(AddressOf getReportParameters), True)
 
         Dim RT As RibbonTab = AddRibbonTab("HireLoan", "Hire / Loan", False)
         TortenixResourceHireLoan1.BuildRibbon(RT, "R")

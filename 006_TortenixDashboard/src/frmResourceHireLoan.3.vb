@@ -22,7 +22,7 @@ Partial Public Class frmResourceHireLoan
         ' A resource still in the Added state has not been saved. The method stops here, but
         ' tblResourceHireLoan has already been replaced and IsNewHire set to True.
         If tblResource.ChangeTracker.State = ObjectState.Added Then
-            CoreFunctions.ShowErrorMessage("Please save this resource before attempting to create a hire.", "Resource")
+            CoreV4.CoreFunctions.ShowErrorMessage("Please save this resource before attempting to create a hire.", "Resource")
             Exit Sub
         End If
 

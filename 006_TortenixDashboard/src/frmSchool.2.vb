@@ -46,18 +46,18 @@ Partial Public Class frmSchool
 
             ' Add any Print Menu Items.....
             If Common.Product.ProductID <> TortenixProductID.GOVERNORSERVICE Then
-                AddPrintMenuItem("SchoolActivityPlan", "Print Activity Plan", "Print an Activity Plan for the currently selected School", "Print", AddressOf getReportParameters, True)
-                AddPrintMenuItem("SchoolSchedule", "Print School Schedules", "Print a Schedule for the currently selected School", "Print", AddressOf getReportParameters, True)
-                AddPrintMenuItem("SchoolAdvice", "Print Service Advice", "Print a Service Advice Document", "Print", AddressOf getReportParameters, True)
-                AddPrintMenuItem("SchoolSLA", "Print School Contracts", "Print a SLA", "Print", AddressOf getReportParameters, True)
-                AddPrintMenuItem("PrintActivityAnalysis", "Print Activity Analysis", "Print an Activity Analysis for the currently selected School", "Print", AddressOf getReportParameters, True)
-                AddPrintMenuItem("InstrumentOnHire", "Print Instruments on Hire", "Print a List of Instruments on Hire for the currently selected School", "Print", AddressOf getReportParameters, True)
-                AddPrintMenuItem("SchoolPupilList", "Print Pupil Lists", "Print a Pupil List for the currently selected School", "Print", AddressOf getReportParameters, True)
-                AddPrintMenuItem("PrintPupilListingByConsentDate", "Print Pupil Listing By Consent Date", "Print a List of Pupils by Consent Date for the currently selected School", "Print", AddressOf getReportParameters, True)
-                AddPrintMenuItem("SchoolContractSummary", "Print School Tuition Requirements", "Print Tuition Requirements for the currently selected School", "Print", AddressOf getReportParameters, True)
-                AddPrintMenuItem("PrintUnscheduledRequirements", "Print Unscheduled Requirements", "Print the Unscheduled Requirements for the currently selected School", "Print", AddressOf getReportParameters, True)
-                AddPrintMenuItem("PrintWaitingList", "Print Waiting List", "Print a Waiting List for the currently selected School", "Print", AddressOf getReportParameters, True)
-                AddPrintMenuItem("Register", "Print Register", "Print a Register for the currently selected School", "Print", AddressOf getReportParameters, True)
+                AddPrintMenuItem("SchoolActivityPlan", "Print Activity Plan", "Print an Activity Plan for the currently selected School", "Print", New dgetReportParameters(AddressOf getReportParameters), True)
+                AddPrintMenuItem("SchoolSchedule", "Print School Schedules", "Print a Schedule for the currently selected School", "Print", New dgetReportParameters(AddressOf getReportParameters), True)
+                AddPrintMenuItem("SchoolAdvice", "Print Service Advice", "Print a Service Advice Document", "Print", New dgetReportParameters(AddressOf getReportParameters), True)
+                AddPrintMenuItem("SchoolSLA", "Print School Contracts", "Print a SLA", "Print", New dgetReportParameters(AddressOf getReportParameters), True)
+                AddPrintMenuItem("PrintActivityAnalysis", "Print Activity Analysis", "Print an Activity Analysis for the currently selected School", "Print", New dgetReportParameters(AddressOf getReportParameters), True)
+                AddPrintMenuItem("InstrumentOnHire", "Print Instruments on Hire", "Print a List of Instruments on Hire for the currently selected School", "Print", New dgetReportParameters(AddressOf getReportParameters), True)
+                AddPrintMenuItem("SchoolPupilList", "Print Pupil Lists", "Print a Pupil List for the currently selected School", "Print", New dgetReportParameters(AddressOf getReportParameters), True)
+                AddPrintMenuItem("PrintPupilListingByConsentDate", "Print Pupil Listing By Consent Date", "Print a List of Pupils by Consent Date for the currently selected School", "Print", New dgetReportParameters(AddressOf getReportParameters), True)
+                AddPrintMenuItem("SchoolContractSummary", "Print School Tuition Requirements", "Print Tuition Requirements for the currently selected School", "Print", New dgetReportParameters(AddressOf getReportParameters), True)
+                AddPrintMenuItem("PrintUnscheduledRequirements", "Print Unscheduled Requirements", "Print the Unscheduled Requirements for the currently selected School", "Print", New dgetReportParameters(AddressOf getReportParameters), True)
+                AddPrintMenuItem("PrintWaitingList", "Print Waiting List", "Print a Waiting List for the currently selected School", "Print", New dgetReportParameters(AddressOf getReportParameters), True)
+                AddPrintMenuItem("Register", "Print Register", "Print a Register for the currently selected School", "Print", New dgetReportParameters(AddressOf getReportParameters), True)
             End If
 
             ' Each fixed contact name maps to a column name built from the configured contact

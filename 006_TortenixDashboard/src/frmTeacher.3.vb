@@ -80,18 +80,18 @@ Partial Public Class frmTeacher
 
             'Setup Print menu
             '********************************************
-            AddPrintMenuItem("PrintTeacherSchedule", "Print Teacher Schedules", "Print a Teacher Schedule for the currently selected Teacher", "Print", AddressOf getReportParameters, True)
-            AddPrintMenuItem("TimesheetClaim", "Print Teacher Timesheet", "Print a Timesheet for the currently selected Teacher", "Print", AddressOf getReportParameters, True)
-            AddPrintMenuItem("TeacherPupilAnalysis", "Print Teacher Pupil Analysis", "Print a Pupil Analysis for the currently selected Teacher", "Print", AddressOf getReportParameters, True)
-            AddPrintMenuItem("TeacherPupilList", "Print Pupil Lists", "Print a Pupil List for the currently selected Teacher", "Print", AddressOf getReportParameters, True)
-            AddPrintMenuItem("Register", "Print Pupil Registers", "Print a Pupil Register for the currently selected Teacher", "Print", AddressOf getReportParameters, True)
-            AddPrintMenuItem("InstrumentOnHire", "Print Instruments on Hire", "Print a List of Instruments on Hire for the currently selected Teacher", "Print", AddressOf getReportParameters, True)
-            AddPrintMenuItem("ClaimAdvice", "Print Pay Claim Advice", "Print a Pay Claim Advice for the currently selected Teacher", "Print", AddressOf getReportParameters, True)
-            AddPrintMenuItem("ClaimSummary", "Print Pay Claim Summary", "Print a Pay Claim Summary for the currently selected Teacher", "Print", AddressOf getReportParameters, True)
-            AddPrintMenuItem("ClaimTeacherContract", "Print Teacher Claim Contracts", "Print a Claim Contract for the currently selected Teacher", "Print", AddressOf getReportParameters, True)
-            AddPrintMenuItem("PrintTeacherAgreement", "Print Teacher Agrement", "Print an Agreement for the currently selected Teacher", "Print", AddressOf getReportParameters, True)
-            AddPrintMenuItem("TeacherActivityPlan", "Print Teacher Activity Plan", "Print an Activity Plan for the currently selected Teacher", "Print", AddressOf getReportParameters, True)
-            AddPrintMenuItem("PrintTeacherAbsence", "Print Teacher Absence", "Print Teacher Absence for the currently selected Teacher", "Print", AddressOf getReportParameters, True)
+            AddPrintMenuItem("PrintTeacherSchedule", "Print Teacher Schedules", "Print a Teacher Schedule for the currently selected Teacher", "Print", New dgetReportParameters(AddressOf getReportParameters), True)
+            AddPrintMenuItem("TimesheetClaim", "Print Teacher Timesheet", "Print a Timesheet for the currently selected Teacher", "Print", New dgetReportParameters(AddressOf getReportParameters), True)
+            AddPrintMenuItem("TeacherPupilAnalysis", "Print Teacher Pupil Analysis", "Print a Pupil Analysis for the currently selected Teacher", "Print", New dgetReportParameters(AddressOf getReportParameters), True)
+            AddPrintMenuItem("TeacherPupilList", "Print Pupil Lists", "Print a Pupil List for the currently selected Teacher", "Print", New dgetReportParameters(AddressOf getReportParameters), True)
+            AddPrintMenuItem("Register", "Print Pupil Registers", "Print a Pupil Register for the currently selected Teacher", "Print", New dgetReportParameters(AddressOf getReportParameters), True)
+            AddPrintMenuItem("InstrumentOnHire", "Print Instruments on Hire", "Print a List of Instruments on Hire for the currently selected Teacher", "Print", New dgetReportParameters(AddressOf getReportParameters), True)
+            AddPrintMenuItem("ClaimAdvice", "Print Pay Claim Advice", "Print a Pay Claim Advice for the currently selected Teacher", "Print", New dgetReportParameters(AddressOf getReportParameters), True)
+            AddPrintMenuItem("ClaimSummary", "Print Pay Claim Summary", "Print a Pay Claim Summary for the currently selected Teacher", "Print", New dgetReportParameters(AddressOf getReportParameters), True)
+            AddPrintMenuItem("ClaimTeacherContract", "Print Teacher Claim Contracts", "Print a Claim Contract for the currently selected Teacher", "Print", New dgetReportParameters(AddressOf getReportParameters), True)
+            AddPrintMenuItem("PrintTeacherAgreement", "Print Teacher Agrement", "Print an Agreement for the currently selected Teacher", "Print", New dgetReportParameters(AddressOf getReportParameters), True)
+            AddPrintMenuItem("TeacherActivityPlan", "Print Teacher Activity Plan", "Print an Activity Plan for the currently selected Teacher", "Print", New dgetReportParameters(AddressOf getReportParameters), True)
+            AddPrintMenuItem("PrintTeacherAbsence", "Print Teacher Absence", "Print Teacher Absence for the currently selected Teacher", "Print", New dgetReportParameters(AddressOf getReportParameters), True)
             '********************************************
 
             tabControl.Tabs("Schedule").Visible = True
