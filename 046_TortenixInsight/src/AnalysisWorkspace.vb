@@ -269,6 +269,174 @@ Public Class AnalysisWorkspace
 
     End Sub
 
+    ''' <summary>
+    ''' Builds a dataset of one row per lowest-level group of the source grid: its group-by
+    ''' columns, the number of rows in the group and each band summary (SumOfAmount and so on).
+    ''' With AnalysisDataCollection Nothing a new collection is opened; otherwise it is rebuilt.
+    ''' </summary>
+    Friend Sub CreateSummaryDataset(ByVal AnalysisDataCollection As AnalysisDataCollection, _
+                                    ByVal SourceAnalysisDataCollection As AnalysisDataCollection)
+
+        Dim Band As Infragistics.Win.UltraWinGrid.UltraGridBand = SourceAnalysisDataCollection.dgAnalysis.DisplayLayout.Bands(0)
+        Dim GroupByColumns As New List(Of Infragistics.Win.UltraWinGrid.UltraGridColumn)
+        For Each Column As Infragistics.Win.UltraWinGrid.UltraGridColumn In Band.SortedColumns
+            If Column.IsGroupByColumn Then GroupByColumns.Add(Column)
+        Next
+        If GroupByColumns.Count = 0 Then
+            CoreFunctions.ShowMessage("Please group the data by one or more columns before creating a summary dataset", "Create Summary Dataset")
+            Exit Sub
+        End If
+
+        Dim NewTableName As String = DerivedTableName(AnalysisDataCollection, SourceAnalysisDataCollection)
+        Dim AnalysisDatatable As New Data.DataTable(NewTableName)
+        Dim SchemaDataSet As Data.DataSet = NewSchemaDataSet(NewTableName)
+        Dim SourceTable As Data.DataTable = SourceAnalysisDataCollection.DataSource.Tables(0)
+
+        For Each Column As Infragistics.Win.UltraWinGrid.UltraGridColumn In GroupByColumns
+            AddDerivedColumn(AnalysisDatatable, SchemaDataSet.Tables(0), Column.Key, SourceTable.Columns(Column.Key).DataType, "Original")
+        Next
+        AddDerivedColumn(AnalysisDatatable, SchemaDataSet.Tables(0), "RecordCount", GetType(Integer), "Count")
+        For Each Summary As Infragistics.Win.UltraWinGrid.SummarySettings In Band.Summaries
+            Dim Prefix As String
+            Select Case Summary.SummaryType
+                Case Infragistics.Win.UltraWinGrid.SummaryType.Average : Prefix = "AveOf"
+                Case Infragistics.Win.UltraWinGrid.SummaryType.Count : Prefix = "CountOf"
+                Case Infragistics.Win.UltraWinGrid.SummaryType.Maximum : Prefix = "MaxOf"
+                Case Infragistics.Win.UltraWinGrid.SummaryType.Minimum : Prefix = "MinOf"
+                Case Infragistics.Win.UltraWinGrid.SummaryType.Sum : Prefix = "SumOf"
+                Case Else : Prefix = Summary.SummaryType.ToString
+            End Select
+            If Not AnalysisDatatable.Columns.Contains(Prefix & Summary.SourceColumn.Key) Then
+                AddDerivedColumn(AnalysisDatatable, SchemaDataSet.Tables(0), Prefix & Summary.SourceColumn.Key, GetType(Object), "Summary")
+            End If
+        Next
+
+        GetGroupRow(Band.Layout.Rows, AnalysisDatatable)
+
+        OpenDerivedDataset(AnalysisDataCollection, SourceAnalysisDataCollection, NewTableName, AnalysisDatatable, SchemaDataSet, AnalysisDataCollection.enumDerivedType.Summary)
+
+    End Sub
+
+    ''' <summary>
+    ''' Builds a dataset of the source grid's visible columns and the rows its filters let through
+    ''' (one row per lowest-level group when the grid is grouped).
+    ''' </summary>
+    Friend Sub CreateNewDataset(ByVal AnalysisDataCollection As AnalysisDataCollection, _
+                                ByVal SourceAnalysisDataCollection As AnalysisDataCollection)
+
+        Dim Band As Infragistics.Win.UltraWinGrid.UltraGridBand = SourceAnalysisDataCollection.dgAnalysis.DisplayLayout.Bands(0)
+        Dim NewTableName As String = DerivedTableName(AnalysisDataCollection, SourceAnalysisDataCollection)
+        Dim AnalysisDatatable As New Data.DataTable(NewTableName)
+        Dim SchemaDataSet As Data.DataSet = NewSchemaDataSet(NewTableName)
+        Dim SourceTable As Data.DataTable = SourceAnalysisDataCollection.DataSource.Tables(0)
+
+        For Each Column As Data.DataColumn In SourceTable.Columns
+            If Band.Columns.Exists(Column.ColumnName) AndAlso Band.Columns(Column.ColumnName).Hidden = False Then
+                AddDerivedColumn(AnalysisDatatable, SchemaDataSet.Tables(0), Column.ColumnName, Column.DataType, "Original")
+            End If
+        Next
+
+        Dim Grouped As Boolean = False
+        For Each Column As Infragistics.Win.UltraWinGrid.UltraGridColumn In Band.SortedColumns
+            If Column.IsGroupByColumn Then Grouped = True
+        Next
+
+        If Grouped Then
+            GetGroupRow(Band.Layout.Rows, AnalysisDatatable)
+        Else
+            For Each row As Infragistics.Win.UltraWinGrid.UltraGridRow In Band.Layout.Rows.GetFilteredInNonGroupByRows
+                If row.Hidden = True Then Continue For
+                Dim SourceRow As DataRow = CType(row.ListObject.row, DataRow)
+                Dim NewRow As Data.DataRow = AnalysisDatatable.NewRow
+                For Each Column As Data.DataColumn In AnalysisDatatable.Columns
+                    NewRow(Column.ColumnName) = SourceRow.Item(Column.ColumnName)
+                Next
+                AnalysisDatatable.Rows.Add(NewRow)
+            Next
+        End If
+
+        OpenDerivedDataset(AnalysisDataCollection, SourceAnalysisDataCollection, NewTableName, AnalysisDatatable, SchemaDataSet, AnalysisDataCollection.enumDerivedType.Dataset)
+
+    End Sub
+
+#End Region
+
+#Region " Derived Datasets "
+
+    ''' <summary>
+    ''' A new derived table is named after its source with the tab count (Sales_2); a rebuilt one
+    ''' keeps its collection's name.
+    ''' </summary>
+    Private Function DerivedTableName(ByVal AnalysisDataCollection As AnalysisDataCollection, ByVal SourceAnalysisDataCollection As AnalysisDataCollection) As String
+        If AnalysisDataCollection IsNot Nothing Then Return DataFunctions.ConvertToValidColumnName(AnalysisDataCollection.Name)
+        Dim TableName As String = SourceAnalysisDataCollection.Name
+        Dim Position As Integer = TableName.LastIndexOf("_")
+        If Position > 0 AndAlso IsNumeric(Mid(TableName, Position + 2)) Then TableName = Mid(TableName, 1, Position)
+        Return DataFunctions.ConvertToValidColumnName(TableName & "_" & Me.tcWorkspace.Tabs.Count)
+    End Function
+
+    Private Function NewSchemaDataSet(ByVal TableName As String) As Data.DataSet
+        Dim SchemaTable As New Data.DataTable(TableName & "Schema")
+        SchemaTable.Columns.Add(New Data.DataColumn("BaseTableName", GetType(System.String)))
+        SchemaTable.Columns.Add(New Data.DataColumn("ColumnName", GetType(System.String)))
+        SchemaTable.Columns.Add(New Data.DataColumn("BaseColumnName", GetType(System.String)))
+        SchemaTable.Columns.Add(New Data.DataColumn("ColumnOrdinal", GetType(System.Int32)))
+        SchemaTable.Columns.Add(New Data.DataColumn("IsAliased", GetType(System.Boolean)))
+        SchemaTable.Columns.Add(New Data.DataColumn("isRTF", GetType(System.Boolean)))
+        Dim SchemaDataSet As New Data.DataSet
+        SchemaDataSet.Tables.Add(SchemaTable)
+        Return SchemaDataSet
+    End Function
+
+    Private Sub AddDerivedColumn(ByVal Table As Data.DataTable, ByVal SchemaTable As Data.DataTable, ByVal ColumnName As String, ByVal DataType As Type, ByVal ColumnType As String)
+        Dim NewColumn As Data.DataColumn = Table.Columns.Add(ColumnName, DataType)
+        NewColumn.ExtendedProperties.Add("Type", ColumnType)
+        Dim SchemaRow As System.Data.DataRow = SchemaTable.NewRow
+        SchemaRow("BaseTableName") = Table.TableName
+        SchemaRow("ColumnName") = ColumnName
+        SchemaRow("BaseColumnName") = ColumnName
+        SchemaRow("ColumnOrdinal") = Table.Columns.Count - 1
+        SchemaRow("IsAliased") = False
+        SchemaRow("isRTF") = False
+        SchemaTable.Rows.Add(SchemaRow)
+    End Sub
+
+    ''' <summary>
+    ''' Opens (or rebinds) the derived collection and records the source grid's sort and grouping
+    ''' it was built from, so a refresh can build it again.
+    ''' </summary>
+    Private Sub OpenDerivedDataset(ByVal AnalysisDataCollection As AnalysisDataCollection, ByVal SourceAnalysisDataCollection As AnalysisDataCollection, ByVal NewTableName As String, ByVal AnalysisDatatable As Data.DataTable, ByVal SchemaDataSet As Data.DataSet, ByVal DerivedType As AnalysisDataCollection.enumDerivedType)
+        Dim SourceDataCollectionColumns As New List(Of AnalysisDataCollection.DataCollectionColumn)
+        For Each Column As Infragistics.Win.UltraWinGrid.UltraGridColumn In SourceAnalysisDataCollection.dgAnalysis.DisplayLayout.Bands(0).SortedColumns
+            SourceDataCollectionColumns.Add(ColumnInfo(Column))
+        Next
+
+        Dim NewDataset As New Data.DataSet
+        NewDataset.Tables.Add(AnalysisDatatable)
+
+        Open(AnalysisDataCollection, SourceAnalysisDataCollection, NewTableName, NewDataset, SchemaDataSet, "")
+        If AnalysisDataCollection Is Nothing Then Exit Sub
+
+        AnalysisDataCollection.DerivedType = DerivedType
+        AnalysisDataCollection.SourceDataCollectionColumns = SourceDataCollectionColumns
+        Me.tcWorkspace.Style = Infragistics.Win.UltraWinTabControl.UltraTabControlStyle.Default
+        Me.tcWorkspace.TabOrientation = Infragistics.Win.UltraWinTabs.TabOrientation.TopLeft
+    End Sub
+
+    ''' <summary>
+    ''' A grid column's layout as a data collection keeps it.
+    ''' </summary>
+    Private Function ColumnInfo(ByVal Column As Infragistics.Win.UltraWinGrid.UltraGridColumn) As AnalysisDataCollection.DataCollectionColumn
+        Dim Info As New AnalysisDataCollection.DataCollectionColumn
+        Info.Key = Column.Key
+        Info.SortIndicator = Column.SortIndicator
+        Info.Hidden = Column.Hidden
+        Info.IsGroupByColumn = Column.IsGroupByColumn
+        Info.Width = CShort(Math.Min(Column.Width, Short.MaxValue))
+        Info.Caption = Column.Header.Caption
+        Return Info
+    End Function
+
 #End Region
 
 #Region " Private Methods "

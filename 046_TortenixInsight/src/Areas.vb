@@ -29,7 +29,7 @@ Public MustInherit Class AreaBase
         End Set
     End Property
     <System.ComponentModel.Browsable(False)>
-    Public ReadOnly Property VisibleHeight(ByVal EvaluatorAssembly As Object, ByVal DataRow As Data.DataRow) As Short
+    Default Public ReadOnly Property VisibleHeight(ByVal EvaluatorAssembly As Object, ByVal DataRow As Data.DataRow) As Short
         Get
             Dim sa As SubArea
             ' A hidden area contributes 0, whatever its sub-areas say. Otherwise the visible
@@ -48,7 +48,7 @@ Public MustInherit Class AreaBase
         End Get
     End Property
     <System.ComponentModel.Browsable(False)>
-    Public ReadOnly Property VisibleHeight(ByVal EvaluatorAssembly As Object) As Short
+    Default Public ReadOnly Property VisibleHeight(ByVal EvaluatorAssembly As Object) As Short
         Get
             Dim sa As SubArea
             ' Works like the overload above, but evaluates against the area's own DataRow.
@@ -296,7 +296,7 @@ Public Class SubArea
         End Set
     End Property
     <System.ComponentModel.Browsable(False)>
-    Public ReadOnly Property VisibleHeight(ByVal EvaluatorAssembly As Object, ByVal DataRow As Data.DataRow) As Short
+    Default Public ReadOnly Property VisibleHeight(ByVal EvaluatorAssembly As Object, ByVal DataRow As Data.DataRow) As Short
         Get
             ' Gives the design height when the Visible formula holds and 0 otherwise.
             ' HeightCanGrow is not taken into account here.

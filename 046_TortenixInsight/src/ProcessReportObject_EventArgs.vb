@@ -11,6 +11,13 @@ Public Class ProcessReportObject_EventArgs
   Enum ProcessReportObjectStageEnum
     OpenDesign
     WritePages
+    ' Names the Dashboard's report forms (006) use: they change the design (bands, columns) once
+    ' it is read, and close with the writing pass.
+    Start = OpenDesign
+    Layout = OpenDesign
+    RePosition = OpenDesign
+    DataStage = OpenDesign
+    [End] = WritePages
   End Enum
 
   Public ReportElement As ReportElement

@@ -389,7 +389,7 @@ Partial Public Class ReportDesigner
                         ElseIf TypeOf propValue Is BooleanFormula Then
                             ' BooleanFormula values are compared on the result of calling each
                             ' one, not on identity.
-                            If CType(propValue, BooleanFormula)() <> CType(propInfo.GetValue(tmpSrcObj, Nothing), BooleanFormula)() Then
+                            If CType(propValue, BooleanFormula)(Nothing, Nothing) <> CType(propInfo.GetValue(tmpSrcObj, Nothing), BooleanFormula)(Nothing, Nothing) Then
                                 propValue = Nothing
                                 Exit For
                             End If
@@ -656,11 +656,9 @@ Partial Public Class ReportDesigner
         Dim pendingMsg As New MSG
         ' Reading Handle creates the window handle if it does not exist yet.
         Dim hwnd As IntPtr = Me.Handle
-        ' The &H1 flag is PM_REMOVE, so each call takes one message in the range msgMin to msgMax
-        ' off this window's queue. The loop ends when none remain.
-        While PeekMessage(pendingMsg, New HandleRef(Me, hwnd), msgMin, msgMax, &H1)
-            ' Discard each pending message in the range.
-        End While
+        ' The pending messages are handled here, before the design goes on (user32's PeekMessage,
+        ' which would drop them unhandled, can't be had); the characters go to the hidden focus box.
+        System.Windows.Forms.Application.DoEvents()
     End Sub
 #End Region
 

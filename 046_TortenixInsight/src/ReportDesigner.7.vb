@@ -44,7 +44,7 @@ Partial Public Class ReportDesigner
             Dim PageCutMapCanvas As DesignUIMap = Nothing
             Dim PageCutMapCanvasHeight As Short = 0
 
-            ReportTreeNode = UiElementExplorer.AddNode(Design, Nothing, "Report")
+            ReportTreeNode = UiElementExplorer.AddNode(Design, CType(Nothing, UltraTreeNode), "Report")
 
             If Me.Design.isSubReport = True Then
                 ' A sub-report's map gets zero page header and footer heights. Page header and

@@ -1,6 +1,9 @@
 Partial Public Class ReportDesigner
   Inherits System.Windows.Forms.UserControl
 
+  'Required by the Windows Form Designer
+  Private components As System.ComponentModel.IContainer
+
   'NOTE: The following procedure is required by the Windows Form Designer
   'It can be modified using the Windows Form Designer.  
   'Do not modify it using the code editor.

@@ -302,7 +302,7 @@ Partial Public Class ReportDocument
         Me.DataSource = DataSource
 
         If CompileReport() Then
-            m_Report = New InsightReport(Design)
+            m_Report = New InsightReport(Design.asReport)
             Dim t As Type = m_Report.EvaluateClassInstance.GetType
             ' The compiled evaluate class must expose __ReportDocumentClassInstance; otherwise
             ' GetProperty returns Nothing and SetValue throws.
@@ -956,7 +956,7 @@ Partial Public Class ReportDocument
                     ' Detail.Item gives the designed height. KeepTogether or HeightCanGrow
                     ' replace it with the measured height, and AddReportArea then uses the
                     ' larger of that and the sum of its sub areas.
-                    Dim SubAreaOffset As Int16 = Detail.Item(Detail.Report.EvaluateClassInstance, Detail.DataRow)
+                    Dim SubAreaOffset As Int16 = Detail.VisibleHeight(Detail.Report.EvaluateClassInstance, Detail.DataRow)
                     Dim SubAreaActualHeight As Int32 = SubAreaOffset
 
                     'The segment Detail
@@ -1020,9 +1020,9 @@ Partial Public Class ReportDocument
 
 
                         If TypeOf ShapeDrawings(SDIndex).InsightRenderObject Is InsightRenderLine Then
-                            CType(ShapeDrawings(SDIndex).InsightRenderObject, InsightRenderLine).y2 = vPagePosition - ShapeDrawings(SDIndex).VerticalOffset + ShapeDrawings(SDIndex).DisplayShape.BottomVertOffset - Design.TopMargin - Segment.Details(0).Item(Segment.Report.EvaluateClassInstance)
+                            CType(ShapeDrawings(SDIndex).InsightRenderObject, InsightRenderLine).y2 = vPagePosition - ShapeDrawings(SDIndex).VerticalOffset + ShapeDrawings(SDIndex).DisplayShape.BottomVertOffset - Design.TopMargin - Segment.Details(0).VisibleHeight(Segment.Report.EvaluateClassInstance)
                         Else
-                            CType(ShapeDrawings(SDIndex).InsightRenderObject, InsightRenderRectangle).Height = vPagePosition - ShapeDrawings(SDIndex).VerticalOffset - Design.TopMargin + ShapeDrawings(SDIndex).DisplayShape.BottomVertOffset - Segment.Details(0).Item(Segment.Report.EvaluateClassInstance)
+                            CType(ShapeDrawings(SDIndex).InsightRenderObject, InsightRenderRectangle).Height = vPagePosition - ShapeDrawings(SDIndex).VerticalOffset - Design.TopMargin + ShapeDrawings(SDIndex).DisplayShape.BottomVertOffset - Segment.Details(0).VisibleHeight(Segment.Report.EvaluateClassInstance)
                         End If
                         'Remove the drawing from the queue
 
@@ -1030,7 +1030,7 @@ Partial Public Class ReportDocument
 
                     End If
                 Next
-                offset += SubArea.Item(Segment.Report.EvaluateClassInstance, SubArea.Parent.DataRow)
+                offset += SubArea.VisibleHeight(Segment.Report.EvaluateClassInstance, DirectCast(SubArea.Parent, AreaBase).DataRow)
             Next
 
         End If
@@ -1094,7 +1094,7 @@ Partial Public Class ReportDocument
                         End Try
 
                     Next
-                    SubAreaOffset = SubAreaOffset + SubArea.Item(Segment.Report.EvaluateClassInstance, SubArea.Parent.DataRow)
+                    SubAreaOffset = SubAreaOffset + SubArea.VisibleHeight(Segment.Report.EvaluateClassInstance, DirectCast(SubArea.Parent, AreaBase).DataRow)
                 Next
 
                 'Clear the detail breaks usage
@@ -1123,7 +1123,7 @@ Partial Public Class ReportDocument
                         End Try
 
                     Next
-                    SubAreaOffset = SubAreaOffset + SubArea.Item(Segment.Report.EvaluateClassInstance, SubArea.Parent.DataRow)
+                    SubAreaOffset = SubAreaOffset + SubArea.VisibleHeight(Segment.Report.EvaluateClassInstance, DirectCast(SubArea.Parent, AreaBase).DataRow)
                 Next
 
             End If
@@ -1486,7 +1486,7 @@ Partial Public Class ReportDocument
     ''' </summary>
     Private Function AddReportArea(InNewPage As Boolean, ByRef NewPageReq As Boolean, Level As Int32, Area As AreaBase, ByRef vPagePosition As Int32, hPagePosition As Int32, ByRef fixedPage As InsightRenderPage, ByRef FixedDocument As InsightRenderDocument, inSubReport As Boolean) As Int32
 
-        Return AddReportArea(InNewPage, NewPageReq, Level, Area, vPagePosition, hPagePosition, fixedPage, FixedDocument, inSubReport, Area.Item(Area.Report.EvaluateClassInstance, Area.DataRow))
+        Return AddReportArea(InNewPage, NewPageReq, Level, Area, vPagePosition, hPagePosition, fixedPage, FixedDocument, inSubReport, Area.VisibleHeight(Area.Report.EvaluateClassInstance, Area.DataRow))
 
     End Function
     ''' <summary>
@@ -1502,7 +1502,7 @@ Partial Public Class ReportDocument
         Dim MasterRecords As Int32
 
         ' An area with zero height draws nothing and leaves the position unchanged.
-        If Area.Item(Area.Report.EvaluateClassInstance, Area.DataRow) Then
+        If Area.VisibleHeight(Area.Report.EvaluateClassInstance, Area.DataRow) Then
             Dim DisplayObjectCount As Int32 = 0
             Dim SubAreaOffset As Int16 = 0
             Dim SubAreaVertOffset As Int32 = 0
@@ -1539,7 +1539,7 @@ Partial Public Class ReportDocument
                         Else
                             ' Fit test example: page height 1000, bottom margin 40 and page
                             ' footer 30 leave 930, so a 50 high area at 900 breaks.
-                            If NewPageReq Or (vPagePosition + Area.Item(Area.Report.EvaluateClassInstance, Area.DataRow) > Design.PageHeight - Design.BottomMargin - Design.PageFooter(Area.Report.EvaluateClassInstance, Area.DataRow)) Then
+                            If NewPageReq Or (vPagePosition + Area.VisibleHeight(Area.Report.EvaluateClassInstance, Area.DataRow) > Design.PageHeight - Design.BottomMargin - Design.PageFooter(Area.Report.EvaluateClassInstance, Area.DataRow)) Then
                                 vPagePosition = NewPage(FixedDocument, fixedPage, Area, vPagePosition, hPagePosition, Level, inSubReport)
                                 NewPageReq = False
                             End If
@@ -2241,7 +2241,7 @@ Partial Public Class ReportDocument
                 Next
 
             Else
-                ActualHeight = Area.Item(Area.Report.EvaluateClassInstance, Area.DataRow)
+                ActualHeight = Area.VisibleHeight(Area.Report.EvaluateClassInstance, Area.DataRow)
             End If
 
         End If

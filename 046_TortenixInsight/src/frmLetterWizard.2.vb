@@ -141,7 +141,7 @@ Partial Public Class frmLetterWizard
         LetterDocument = New ReportDocument()
         ' In stand-alone mode the wizard jumps to the name and address tab; otherwise the preset
         ' option is chosen and communication info is loaded.
-        If (AnalysisBase.StandAloneMode()) Then
+        If (AnalysisBase.StandAloneMode) Then
             tcWizard.Tabs("NameAddressInfo").Selected = True
         Else
             rdoPreset.Checked = True

@@ -590,6 +590,45 @@ Public Class frmWorkspaceWizard
 
     End Sub
 
+    ''' <summary>
+    ''' Opens the settings panel on the chosen connection, filled with its values. Its type stays
+    ''' as it is, so the type choice is hidden.
+    ''' </summary>
+    Private Sub btnEditConnection_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        If Me.Connection Is Nothing Then Exit Sub
+        If Me.BackgroundWorker1.IsBusy Then Me.BackgroundWorker1.CancelAsync()
+        Me.ConnectionEditMode = ConnectionEditModeEnum.Edit
+        Me.txtConnectionName.Text = Me.Connection.ConnectionName
+        Select Case Me.Connection.ConnectionType
+            Case Connection.ConnectionTypeEnum.SQLServer
+                Me.cboSQLServer.Text = Me.Connection.SQLServerName
+                Me.cboSQLDatabase.Text = Me.Connection.SQLDatabaseName
+                Me.chkSQLIntegratedSecurity.Checked = Me.Connection.SQLIntegratedSecurity
+                Me.txtSQLUsername.Text = Me.Connection.SQLLogin
+                Me.txtSQLPassword.Text = Me.Connection.SQLPassword
+            Case Connection.ConnectionTypeEnum.AccessDatabase
+                Me.txtAccessDatabase.Text = Me.Connection.FileName
+                Me.txtAccessPassword.Text = Me.Connection.SQLPassword
+            Case Connection.ConnectionTypeEnum.DelimitedFile
+                Me.txtFlatFileName.Text = Me.Connection.FileName
+                Me.chkFirstRowContainsColumnNames.Checked = Me.Connection.FirstRowContainsColumnNames
+                Me.txtDelimiter.Text = Me.Connection.Delimiter
+            Case Connection.ConnectionTypeEnum.Excel
+                Me.txtExcelFile.Text = Me.Connection.FileName
+                Me.chkTitleRow.Checked = Me.Connection.FirstRowContainsColumnNames
+                Me.txtWorkSheetNo.Value = Me.Connection.ExcelSheet
+        End Select
+        ' Option values 3 to 6 are the four kinds of connection the panel can edit; choosing the
+        ' value shows that kind's tab.
+        If Me.Connection.ConnectionType >= Connection.ConnectionTypeEnum.SQLServer AndAlso Me.Connection.ConnectionType <= Connection.ConnectionTypeEnum.Excel Then
+            Me.optConnectionType.Value = CInt(Me.Connection.ConnectionType)
+        End If
+        gbConnectTypes.Visible = False
+        btnConnectionDelete.Visible = True
+        Me.cboConnection.Enabled = False
+        Me.gbConnection.Visible = True
+    End Sub
+
     Private Sub btnConnectionCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnConnectionCancel.Click
         Me.gbConnection.Visible = False
         Me.ConnectionEditMode = ConnectionEditModeEnum.None

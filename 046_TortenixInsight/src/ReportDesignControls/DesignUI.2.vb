@@ -152,7 +152,7 @@ Namespace ReportDesignControls
     ''' Computes the bounding box of the selection, places the red lines on it, and makes it the new
     ''' origin for all later Adjust calls.
     ''' </summary>
-    Protected Friend Sub OutlineSelected(ByVal SelectingAreaBaseLine As Boolean, Optional ByVal ClearMatchLines As Boolean = True)
+    Protected Friend Sub OutlineSelected(Optional ByVal SelectingAreaBaseLine As Boolean = False, Optional ByVal ClearMatchLines As Boolean = True)
 
       Dim selUIObject As DesignUIBase
       Dim selLeft, selTop As Int16
