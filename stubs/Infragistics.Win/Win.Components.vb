@@ -166,6 +166,16 @@ Namespace Infragistics.Win.UltraWinSpellChecker
     Public Enum SpellCheckingMode
         AsYouType = 0
         Manual
+        AllAtOnce
+        AllControlsOnForm
+        AutoIncremental
+        AutoSuggest
+        Dialog
+        Disabled
+        OnDemand
+        OnRequest
+        OptionsDialog
+        PerForm
     End Enum
 
     Public Class SpellCheckerSettings

@@ -364,6 +364,7 @@ Namespace Infragistics.Win
         Picture
         DisplayTextAndPicture
         DataValue
+        DataValueAndPicture
     End Enum
 
     Public Enum ValueListSortStyle

@@ -827,6 +827,15 @@ Namespace Infragistics.Win.UltraWinGrid
         Public ReadOnly Property Cell As UltraGridCell
     End Class
 
+    Public Delegate Sub CellEventHandler(sender As Object, e As CellEventArgs)
+
+    Public Class ClickCellEventArgs
+        Inherits CellEventArgs
+        Public Sub New(cell As UltraGridCell)
+            MyBase.New(cell)
+        End Sub
+    End Class
+
     Public Class CancelableCellEventArgs
         Inherits CancelEventArgs
         Public Sub New(cell As UltraGridCell)
@@ -1065,8 +1074,8 @@ Namespace Infragistics.Win.UltraWinGrid
         Public Event BeforeRowUpdate As EventHandler(Of CancelableRowEventArgs)
         Public Event BeforeCellUpdate As EventHandler(Of BeforeCellUpdateEventArgs)
         Public Event ClickCellButton As EventHandler(Of CellEventArgs)
-        Public Event ClickCell As EventHandler(Of EventArgs)
-        Public Event CellChange As EventHandler(Of CellEventArgs)
+        Public Event ClickCell As EventHandler(Of ClickCellEventArgs)
+        Public Event CellChange As CellEventHandler
         Public Event AfterRowsDeleted As EventHandler
         Public Event BeforeRowsDeleted As EventHandler(Of BeforeRowsDeletedEventArgs)
         Public Event AfterRowInsert As EventHandler(Of RowEventArgs)

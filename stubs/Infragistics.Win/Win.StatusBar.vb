@@ -22,6 +22,8 @@ Namespace Infragistics.Win.UltraWinStatusBar
         Marquee
         LinkLabel
         ZoomSlider
+        Control
+        TextAndProgressBar
     End Enum
 
     Public Enum PanelSizingMode
@@ -38,6 +40,9 @@ Namespace Infragistics.Win.UltraWinStatusBar
         Office2003
         Office2007
         VisualStudio2005
+        OutlookExpress
+        Browser
+        StackedWideAlignment
     End Enum
 
     Partial Public Class ProgressBarInfo

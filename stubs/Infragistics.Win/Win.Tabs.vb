@@ -39,6 +39,13 @@ Namespace Infragistics.Win.UltraWinTabControl
         VisualStudio
         Visio
         Normal = [Default]
+        Office2010Ribbon
+        SquareColored
+        WindowsVistaCalendar
+        VisualStudio2008
+        ExplorerBarGroup
+        IE7
+        IE8Vista
     End Enum
 
     ''' <summary>The page of controls that one tab shows.</summary>

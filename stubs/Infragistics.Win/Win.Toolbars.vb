@@ -13,6 +13,7 @@ Namespace Infragistics.Win.UltraWinToolbars
         ImageOnly
         Normal
         Large
+        Small
     End Enum
 
     Public Enum DockedPosition
@@ -30,6 +31,8 @@ Namespace Infragistics.Win.UltraWinToolbars
         TextOnlyAlways
         ImageAndText
         DefaultForToolType
+        AppearancesOnly
+        ImageOnlyOnRibbon
     End Enum
 
     Public Enum GrabHandleStyle
