@@ -94,12 +94,12 @@ Public Class Centre
         Dim LookupObj As Manager.DataObject.DataObjectLookupBase(Of dtoCentreLookup) = Nothing
         Dim LookupBase As New LookupBase(Of dtoCentreLookup)(ConnectionKey)
 
-        If Not Connector.isTortenixLive Then
+        If Not Connector.ConnectorSharedData.isTortenixLive Then
             LookupObj = LookupBase.GetLookupCache("Centre")
         End If
         If LookupObj Is Nothing Then
             LookupObj = Client.CentreLK(ConnectionKey)
-            If Not Connector.isTortenixLive Then LookupBase.SaveLookupCache(LookupObj)
+            If Not Connector.ConnectorSharedData.isTortenixLive Then LookupBase.SaveLookupCache(LookupObj)
         End If
 
         If Not IncludeArchive Then
@@ -122,12 +122,12 @@ Public Class Centre
         Dim LookupObj As Manager.DataObject.DataObjectLookupBase(Of dtoVenueRoomLookup) = Nothing
         Dim LookupBase As New LookupBase(Of dtoVenueRoomLookup)(ConnectionKey)
 
-        If Not Connector.isTortenixLive Then
+        If Not Connector.ConnectorSharedData.isTortenixLive Then
             LookupObj = LookupBase.GetLookupCache("CentreRoom")
         End If
         If LookupObj Is Nothing Then
             LookupObj = Client.CentreRoomLK(ConnectionKey)
-            If Not Connector.isTortenixLive Then LookupBase.SaveLookupCache(LookupObj)
+            If Not Connector.ConnectorSharedData.isTortenixLive Then LookupBase.SaveLookupCache(LookupObj)
         End If
 
         If Not IncludeArchive Then

@@ -73,12 +73,12 @@ Public Class CoachRoute
         Dim LookupObj As Manager.DataObject.DataObjectLookupBase(Of dtoCoachRouteLookup) = Nothing
         Dim LookupBase As New LookupBase(Of dtoCoachRouteLookup)(ConnectionKey)
 
-        If Not Connector.isTortenixLive Then
+        If Not Connector.ConnectorSharedData.isTortenixLive Then
             LookupObj = LookupBase.GetLookupCache("CoachRoute")
         End If
         If LookupObj Is Nothing Then
             LookupObj = Client.CoachRouteLK(ConnectionKey)
-            If Not Connector.isTortenixLive Then LookupBase.SaveLookupCache(LookupObj)
+            If Not Connector.ConnectorSharedData.isTortenixLive Then LookupBase.SaveLookupCache(LookupObj)
         End If
 
         If Not IncludeArchive Then
@@ -109,12 +109,12 @@ Public Class CoachRoute
         Dim LookupObj As Manager.DataObject.DataObjectLookupBase(Of dtoCoachRouteStopLookup) = Nothing
         Dim LookupBase As New LookupBase(Of dtoCoachRouteStopLookup)(ConnectionKey)
 
-        If Not Connector.isTortenixLive Then
+        If Not Connector.ConnectorSharedData.isTortenixLive Then
             LookupObj = LookupBase.GetLookupCache("CoachRouteStop")
         End If
         If LookupObj Is Nothing Then
             LookupObj = Client.CoachRouteStopLK(ConnectionKey)
-            If Not Connector.isTortenixLive Then LookupBase.SaveLookupCache(LookupObj)
+            If Not Connector.ConnectorSharedData.isTortenixLive Then LookupBase.SaveLookupCache(LookupObj)
         End If
 
         If CoachRoute <> Guid.Empty Then

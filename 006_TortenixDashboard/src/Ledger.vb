@@ -12,6 +12,25 @@ Imports Tortenix.Manager.DataObject
 Public Class Ledger
     Inherits DashboardWCFClientBase(Of Tortenix.IDataAccess.ILedger)
 
+    ''' <summary>
+    ''' The ledger's transaction type codes (DebitTransType, CreditTransType of an allocation).
+    ''' </summary>
+    ''' <summary>
+    ''' The kind of account a ledger belongs to: a debtor's ledger holds sales invoices (110),
+    ''' any other purchase invoices (210).
+    ''' </summary>
+    Public Enum AccountType As Byte
+        Debtor = 0
+        Creditor = 1
+    End Enum
+
+    Public Enum PostType As Short
+        SalesInvoices = 110
+        SalesCredits = 120
+        BankReceipts = 520
+        Journals = 810
+    End Enum
+
     Public Sub New(ConnectionKey As ConnectionContext)
         MyBase.New(ConnectionKey)
     End Sub

@@ -10,6 +10,20 @@ Imports Tortenix.Manager.DataObject
 Public Class Schedule
     Inherits DashboardWCFClientBase(Of Tortenix.IDataAccess.ISchedule)
 
+    ''' <summary>
+    ''' The kind of activity plan a form creates or shows.
+    ''' </summary>
+    Public Enum ActivityType
+        SchoolActivity
+        CentreActivity
+        GroupActivity
+        ModuleActivity
+        Allowance
+        ExperienceActivity
+        ExternalActivity
+        HomeEducation
+    End Enum
+
     Public Sub New(ConnectionKey As ConnectionContext)
         MyBase.New(ConnectionKey)
     End Sub
@@ -60,6 +74,13 @@ Public Class Schedule
 
     Public Function GetScheduleProvisionsByActivityPlan(ByVal ActivityPlan As System.Guid, ByVal FromDate As System.DateTime, ByVal ToDate As System.DateTime, ByVal DisplayVersion As System.Boolean) As List(Of tblProvision)
         Return Client.GetScheduleProvisionsByActivityPlan(ConnectionKey, ActivityPlan, FromDate, ToDate, DisplayVersion)
+    End Function
+
+    ''' <summary>
+    ''' The activity plan, read with its summaries.
+    ''' </summary>
+    Public Function GetActivityPlan(ByVal ActivityPlan As System.Guid) As tblActivityPlan
+        Return GetActivityPlanWithSummaries(ActivityPlan)
     End Function
 
     Public Function GetActivityPlanWithSummaries(ByVal ActivityPlan As System.Guid) As tblActivityPlan
