@@ -47,7 +47,7 @@ Public Class AcademicYearViewModel
             If UserGetLabelDsc(NameOf(AcademicYear), tmp) Then
                 Return tmp
             Else
-                Return Core.XperiosLanguage.GetLanguageString("AcademicYear", "Academic Year")
+                Return XperiosLanguage.GetLanguageString("AcademicYear", "Academic Year")
             End If
         End Get
     End Property
@@ -83,7 +83,7 @@ Public Class AcademicYearViewModel
         Get
             Dim tmp As String = Me.UserDefinedToolTip("AcademicYear")
             If tmp = "" Then
-                tmp = Core.XperiosLanguage.GetLanguageString("AcademicYear_ToolTip", "Enter Academic Year")
+                tmp = XperiosLanguage.GetLanguageString("AcademicYear_ToolTip", "Enter Academic Year")
             End If
 
             Return tmp
@@ -129,7 +129,7 @@ Public Class AcademicYearViewModel
             If UserGetLabelDsc(NameOf(AcademicYearDsc), tmp) Then
                 Return tmp
             Else
-                Return Core.XperiosLanguage.GetLanguageString("AcademicYearDsc", "Academic Year")
+                Return XperiosLanguage.GetLanguageString("AcademicYearDsc", "Academic Year")
             End If
         End Get
     End Property
@@ -171,7 +171,7 @@ Public Class AcademicYearViewModel
         Get
             Dim tmp As String = Me.UserDefinedToolTip("AcademicYearDsc")
             If tmp = "" Then
-                tmp = Core.XperiosLanguage.GetLanguageString("AcademicYearDsc_ToolTip", "Enter Academic Year")
+                tmp = XperiosLanguage.GetLanguageString("AcademicYearDsc_ToolTip", "Enter Academic Year")
             End If
 
             Return tmp
@@ -214,7 +214,7 @@ Public Class AcademicYearViewModel
             If UserGetLabelDsc(NameOf(AcademicYearNo), tmp) Then
                 Return tmp
             Else
-                Return Core.XperiosLanguage.GetLanguageString("AcademicYearNo", "Academic Year No")
+                Return XperiosLanguage.GetLanguageString("AcademicYearNo", "Academic Year No")
             End If
         End Get
     End Property
@@ -256,7 +256,7 @@ Public Class AcademicYearViewModel
         Get
             Dim tmp As String = Me.UserDefinedToolTip("AcademicYearNo")
             If tmp = "" Then
-                tmp = Core.XperiosLanguage.GetLanguageString("AcademicYearNo_ToolTip", "Enter Academic Year No")
+                tmp = XperiosLanguage.GetLanguageString("AcademicYearNo_ToolTip", "Enter Academic Year No")
             End If
 
             Return tmp
@@ -313,7 +313,7 @@ Public Class AcademicYearViewModel
             If UserGetLabelDsc(NameOf(DefaultFirstSession), tmp) Then
                 Return tmp
             Else
-                Return Core.XperiosLanguage.GetLanguageString("DefaultFirstSession", "Default First Session")
+                Return XperiosLanguage.GetLanguageString("DefaultFirstSession", "Default First Session")
             End If
         End Get
     End Property
@@ -355,7 +355,7 @@ Public Class AcademicYearViewModel
         Get
             Dim tmp As String = Me.UserDefinedToolTip("DefaultFirstSession")
             If tmp = "" Then
-                tmp = Core.XperiosLanguage.GetLanguageString("DefaultFirstSession_ToolTip", "Enter Default First Session")
+                tmp = XperiosLanguage.GetLanguageString("DefaultFirstSession_ToolTip", "Enter Default First Session")
             End If
 
             Return tmp
@@ -398,7 +398,7 @@ Public Class AcademicYearViewModel
             If UserGetLabelDsc(NameOf(DefaultSessions), tmp) Then
                 Return tmp
             Else
-                Return Core.XperiosLanguage.GetLanguageString("DefaultSessions", "Default Sessions")
+                Return XperiosLanguage.GetLanguageString("DefaultSessions", "Default Sessions")
             End If
         End Get
     End Property
@@ -434,7 +434,7 @@ Public Class AcademicYearViewModel
         Get
             Dim tmp As String = Me.UserDefinedToolTip("DefaultSessions")
             If tmp = "" Then
-                tmp = Core.XperiosLanguage.GetLanguageString("DefaultSessions_ToolTip", "Enter Default Sessions")
+                tmp = XperiosLanguage.GetLanguageString("DefaultSessions_ToolTip", "Enter Default Sessions")
             End If
 
             Return tmp
@@ -505,7 +505,7 @@ Public Class AcademicYearViewModel
                 Return tmp
 
             Else
-                Return Core.XperiosLanguage.GetLanguageString("OpenIndividualApplicationInvoicing", "Open Individual Application Invoicing")
+                Return XperiosLanguage.GetLanguageString("OpenIndividualApplicationInvoicing", "Open Individual Application Invoicing")
 
             End If
         End Get
@@ -566,7 +566,7 @@ Public Class AcademicYearViewModel
         Get
             Dim tmp As String = Me.UserDefinedToolTip("OpenIndividualApplicationInvoicing")
             If tmp = "" Then
-                tmp = Core.XperiosLanguage.GetLanguageString("OpenIndividualApplicationInvoicing_ToolTip", "Enter Open Individual Application Invoicing")
+                tmp = XperiosLanguage.GetLanguageString("OpenIndividualApplicationInvoicing_ToolTip", "Enter Open Individual Application Invoicing")
             End If
 
             Return tmp
@@ -634,7 +634,7 @@ Public Class AcademicYearViewModel
                 Return tmp
 
             Else
-                Return Core.XperiosLanguage.GetLanguageString("OpenIndividualInvoicing", "Open Individual Invoicing")
+                Return XperiosLanguage.GetLanguageString("OpenIndividualInvoicing", "Open Individual Invoicing")
 
             End If
         End Get
@@ -689,7 +689,7 @@ Public Class AcademicYearViewModel
         Get
             Dim tmp As String = Me.UserDefinedToolTip("OpenIndividualInvoicing")
             If tmp = "" Then
-                tmp = Core.XperiosLanguage.GetLanguageString("OpenIndividualInvoicing_ToolTip", "Enter Open Individual Invoicing")
+                tmp = XperiosLanguage.GetLanguageString("OpenIndividualInvoicing_ToolTip", "Enter Open Individual Invoicing")
             End If
 
             Return tmp
@@ -757,7 +757,7 @@ Public Class AcademicYearViewModel
                 Return tmp
 
             Else
-                Return Core.XperiosLanguage.GetLanguageString("OpenOrganisationApplicationInvoicing", "Open Organisation Application Invoicing")
+                Return XperiosLanguage.GetLanguageString("OpenOrganisationApplicationInvoicing", "Open Organisation Application Invoicing")
 
             End If
         End Get
@@ -812,7 +812,7 @@ Public Class AcademicYearViewModel
         Get
             Dim tmp As String = Me.UserDefinedToolTip("OpenOrganisationApplicationInvoicing")
             If tmp = "" Then
-                tmp = Core.XperiosLanguage.GetLanguageString("OpenOrganisationApplicationInvoicing_ToolTip", "Enter Open Organisation Application Invoicing")
+                tmp = XperiosLanguage.GetLanguageString("OpenOrganisationApplicationInvoicing_ToolTip", "Enter Open Organisation Application Invoicing")
             End If
 
             Return tmp
@@ -880,7 +880,7 @@ Public Class AcademicYearViewModel
                 Return tmp
 
             Else
-                Return Core.XperiosLanguage.GetLanguageString("OpenOrganisationInvoicing", "Open Organisation Invoicing")
+                Return XperiosLanguage.GetLanguageString("OpenOrganisationInvoicing", "Open Organisation Invoicing")
 
             End If
         End Get
@@ -935,7 +935,7 @@ Public Class AcademicYearViewModel
         Get
             Dim tmp As String = Me.UserDefinedToolTip("OpenOrganisationInvoicing")
             If tmp = "" Then
-                tmp = Core.XperiosLanguage.GetLanguageString("OpenOrganisationInvoicing_ToolTip", "Enter Open Organisation Invoicing")
+                tmp = XperiosLanguage.GetLanguageString("OpenOrganisationInvoicing_ToolTip", "Enter Open Organisation Invoicing")
             End If
 
             Return tmp
@@ -978,7 +978,7 @@ Public Class AcademicYearViewModel
             If UserGetLabelDsc(NameOf(OpenProgression), tmp) Then
                 Return tmp
             Else
-                Return Core.XperiosLanguage.GetLanguageString("OpenProgression", "Open Progression")
+                Return XperiosLanguage.GetLanguageString("OpenProgression", "Open Progression")
             End If
         End Get
     End Property
@@ -1014,7 +1014,7 @@ Public Class AcademicYearViewModel
         Get
             Dim tmp As String = Me.UserDefinedToolTip("OpenProgression")
             If tmp = "" Then
-                tmp = Core.XperiosLanguage.GetLanguageString("OpenProgression_ToolTip", "Enter Open Progression")
+                tmp = XperiosLanguage.GetLanguageString("OpenProgression_ToolTip", "Enter Open Progression")
             End If
 
             Return tmp
@@ -1057,7 +1057,7 @@ Public Class AcademicYearViewModel
             If UserGetLabelDsc(NameOf(OpenSchedule), tmp) Then
                 Return tmp
             Else
-                Return Core.XperiosLanguage.GetLanguageString("OpenSchedule", "Open Schedule")
+                Return XperiosLanguage.GetLanguageString("OpenSchedule", "Open Schedule")
             End If
         End Get
     End Property
@@ -1093,7 +1093,7 @@ Public Class AcademicYearViewModel
         Get
             Dim tmp As String = Me.UserDefinedToolTip("OpenSchedule")
             If tmp = "" Then
-                tmp = Core.XperiosLanguage.GetLanguageString("OpenSchedule_ToolTip", "When switched on this will result in Schedules from the previous year progressing into this year")
+                tmp = XperiosLanguage.GetLanguageString("OpenSchedule_ToolTip", "When switched on this will result in Schedules from the previous year progressing into this year")
             End If
 
             Return tmp
@@ -1296,13 +1296,13 @@ Public Class AcademicYearViewModel
 
     Public ReadOnly Property AnnualSchedule_Label As String
         Get
-            Return Core.XperiosLanguage.GetLanguageString("AnnualSchedule_Label", "Annual Schedule")
+            Return XperiosLanguage.GetLanguageString("AnnualSchedule_Label", "Annual Schedule")
         End Get
     End Property
 
     Public ReadOnly Property TermSchedule_Label As String
         Get
-            Return Core.XperiosLanguage.GetLanguageString("TermSchedule_Label", "Term Schedule")
+            Return XperiosLanguage.GetLanguageString("TermSchedule_Label", "Term Schedule")
         End Get
     End Property
 
@@ -1313,13 +1313,13 @@ Public Class AcademicYearViewModel
 
     Public ReadOnly Property TabDetail_Label As String
         Get
-            Return Core.XperiosLanguage.GetLanguageString("TabDetail_Label", "Detail")
+            Return XperiosLanguage.GetLanguageString("TabDetail_Label", "Detail")
         End Get
     End Property
 
     Public ReadOnly Property TabNon_Working_Dates_Label As String
         Get
-            Return Core.XperiosLanguage.GetLanguageString("TabNon_Working_Dates_Label", "Non Working Dates")
+            Return XperiosLanguage.GetLanguageString("TabNon_Working_Dates_Label", "Non Working Dates")
         End Get
     End Property
 

@@ -49,8 +49,8 @@ Partial Public Class ActivityPlanViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' run default logic
                     Select Case Me.ViewMode
-                        Case Tortenix.Xperios.Core.XperiosModelViewContainer.ViewModeEnum.CreateXperios OrElse
-                            Tortenix.Xperios.Core.XperiosModelViewContainer.ViewModeEnum.ModifyXperios
+                        Case TortenixCoreEnums.ViewModeEnum.CreateXperios OrElse
+                            TortenixCoreEnums.ViewModeEnum.ModifyXperios
                             ' visible logic
                             If (Me.ServiceType_AssignmentInfo = "") Then
                                 ' Reached when the text is empty or Nothing. VB string comparison
@@ -117,8 +117,8 @@ Partial Public Class ActivityPlanViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' run default logic
                     Select Case Me.ViewMode
-                        Case Tortenix.Xperios.Core.XperiosModelViewContainer.ViewModeEnum.CreateXperios OrElse
-                            Tortenix.Xperios.Core.XperiosModelViewContainer.ViewModeEnum.ModifyXperios
+                        Case TortenixCoreEnums.ViewModeEnum.CreateXperios OrElse
+                            TortenixCoreEnums.ViewModeEnum.ModifyXperios
                             ' visible logic
                             If (Me.ServiceType_ApplicationText = "") Then
                                 ' Empty and Nothing both land here, because VB compares Nothing
@@ -179,8 +179,8 @@ Partial Public Class ActivityPlanViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' run default logic
                     Select Case Me.ViewMode
-                        Case Tortenix.Xperios.Core.XperiosModelViewContainer.ViewModeEnum.CreateXperios OrElse
-                            Tortenix.Xperios.Core.XperiosModelViewContainer.ViewModeEnum.ModifyXperios
+                        Case TortenixCoreEnums.ViewModeEnum.CreateXperios OrElse
+                            TortenixCoreEnums.ViewModeEnum.ModifyXperios
                             ' visible logic
                             If (Me.ServiceType_AcceptedText = "") Then
                                 ' Empty and Nothing both land here, because VB compares Nothing
@@ -241,8 +241,8 @@ Partial Public Class ActivityPlanViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' run default logic
                     Select Case Me.ViewMode
-                        Case Tortenix.Xperios.Core.XperiosModelViewContainer.ViewModeEnum.CreateXperios OrElse
-                            Tortenix.Xperios.Core.XperiosModelViewContainer.ViewModeEnum.ModifyXperios
+                        Case TortenixCoreEnums.ViewModeEnum.CreateXperios OrElse
+                            TortenixCoreEnums.ViewModeEnum.ModifyXperios
                             ' visible logic
                             If (Me.ServiceType_OfferAcceptanceInfo = "") Then
                                 ' Empty and Nothing both land here, because VB compares Nothing
@@ -303,8 +303,8 @@ Partial Public Class ActivityPlanViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' run default logic
                     Select Case Me.ViewMode
-                        Case Tortenix.Xperios.Core.XperiosModelViewContainer.ViewModeEnum.CreateXperios OrElse
-                            Tortenix.Xperios.Core.XperiosModelViewContainer.ViewModeEnum.ModifyXperios
+                        Case TortenixCoreEnums.ViewModeEnum.CreateXperios OrElse
+                            TortenixCoreEnums.ViewModeEnum.ModifyXperios
                             ' visible logic
                             If (Me.ServiceType_WithdrawalEmailText = "") Then
                                 ' Empty and Nothing both land here, because VB compares Nothing
@@ -365,8 +365,8 @@ Partial Public Class ActivityPlanViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' run default logic
                     Select Case Me.ViewMode
-                        Case Tortenix.Xperios.Core.XperiosModelViewContainer.ViewModeEnum.CreateXperios OrElse
-                            Tortenix.Xperios.Core.XperiosModelViewContainer.ViewModeEnum.ModifyXperios
+                        Case TortenixCoreEnums.ViewModeEnum.CreateXperios OrElse
+                            TortenixCoreEnums.ViewModeEnum.ModifyXperios
                             ' visible logic
 
                             visible = True
@@ -422,8 +422,8 @@ Partial Public Class ActivityPlanViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' run default logic
                     Select Case Me.ViewMode
-                        Case Tortenix.Xperios.Core.XperiosModelViewContainer.ViewModeEnum.CreateXperios OrElse
-                            Tortenix.Xperios.Core.XperiosModelViewContainer.ViewModeEnum.ModifyXperios
+                        Case TortenixCoreEnums.ViewModeEnum.CreateXperios OrElse
+                            TortenixCoreEnums.ViewModeEnum.ModifyXperios
                             ' visible logic
 
                             visible = True
@@ -479,8 +479,8 @@ Partial Public Class ActivityPlanViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' run default logic
                     Select Case Me.ViewMode
-                        Case Tortenix.Xperios.Core.XperiosModelViewContainer.ViewModeEnum.CreateXperios OrElse
-                            Tortenix.Xperios.Core.XperiosModelViewContainer.ViewModeEnum.ModifyXperios
+                        Case TortenixCoreEnums.ViewModeEnum.CreateXperios OrElse
+                            TortenixCoreEnums.ViewModeEnum.ModifyXperios
                             ' visible logic
 
                             visible = True
@@ -536,8 +536,8 @@ Partial Public Class ActivityPlanViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' run default logic
                     Select Case Me.ViewMode
-                        Case Tortenix.Xperios.Core.XperiosModelViewContainer.ViewModeEnum.CreateXperios OrElse
-                            Tortenix.Xperios.Core.XperiosModelViewContainer.ViewModeEnum.ModifyXperios
+                        Case TortenixCoreEnums.ViewModeEnum.CreateXperios OrElse
+                            TortenixCoreEnums.ViewModeEnum.ModifyXperios
                             ' visible logic
 
                             visible = True
@@ -593,8 +593,8 @@ Partial Public Class ActivityPlanViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' run default logic
                     Select Case Me.ViewMode
-                        Case Tortenix.Xperios.Core.XperiosModelViewContainer.ViewModeEnum.CreateXperios OrElse
-                            Tortenix.Xperios.Core.XperiosModelViewContainer.ViewModeEnum.ModifyXperios
+                        Case TortenixCoreEnums.ViewModeEnum.CreateXperios OrElse
+                            TortenixCoreEnums.ViewModeEnum.ModifyXperios
                             ' visible logic
 
                             visible = True
@@ -650,8 +650,8 @@ Partial Public Class ActivityPlanViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' run default logic
                     Select Case Me.ViewMode
-                        Case Tortenix.Xperios.Core.XperiosModelViewContainer.ViewModeEnum.CreateXperios OrElse
-                            Tortenix.Xperios.Core.XperiosModelViewContainer.ViewModeEnum.ModifyXperios
+                        Case TortenixCoreEnums.ViewModeEnum.CreateXperios OrElse
+                            TortenixCoreEnums.ViewModeEnum.ModifyXperios
                             ' visible logic
                             If (Me.ServiceType_ProgressActivitiesReminderPeriod = 0) Then
                                 ' A zero reminder period hides the field in this branch.
@@ -708,8 +708,8 @@ Partial Public Class ActivityPlanViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' run default logic
                     Select Case Me.ViewMode
-                        Case Tortenix.Xperios.Core.XperiosModelViewContainer.ViewModeEnum.CreateXperios OrElse
-                            Tortenix.Xperios.Core.XperiosModelViewContainer.ViewModeEnum.ModifyXperios
+                        Case TortenixCoreEnums.ViewModeEnum.CreateXperios OrElse
+                            TortenixCoreEnums.ViewModeEnum.ModifyXperios
                             ' visible logic
 
                             visible = True
@@ -808,8 +808,8 @@ Partial Public Class ActivityPlanViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' run default logic
                     Select Case Me.ViewMode
-                        Case Tortenix.Xperios.Core.XperiosModelViewContainer.ViewModeEnum.CreateXperios OrElse
-                            Tortenix.Xperios.Core.XperiosModelViewContainer.ViewModeEnum.ModifyXperios
+                        Case TortenixCoreEnums.ViewModeEnum.CreateXperios OrElse
+                            TortenixCoreEnums.ViewModeEnum.ModifyXperios
                             ' visible logic
 
                             visible = True
@@ -953,8 +953,8 @@ Partial Public Class ActivityPlanViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' run default logic
                     Select Case Me.ViewMode
-                        Case Tortenix.Xperios.Core.XperiosModelViewContainer.ViewModeEnum.CreateXperios OrElse
-                            Tortenix.Xperios.Core.XperiosModelViewContainer.ViewModeEnum.ModifyXperios
+                        Case TortenixCoreEnums.ViewModeEnum.CreateXperios OrElse
+                            TortenixCoreEnums.ViewModeEnum.ModifyXperios
                             ' visible logic
 
                             visible = True
@@ -1038,8 +1038,8 @@ Partial Public Class ActivityPlanViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' run default logic
                     Select Case Me.ViewMode
-                        Case Tortenix.Xperios.Core.XperiosModelViewContainer.ViewModeEnum.CreateXperios OrElse
-                            Tortenix.Xperios.Core.XperiosModelViewContainer.ViewModeEnum.ModifyXperios
+                        Case TortenixCoreEnums.ViewModeEnum.CreateXperios OrElse
+                            TortenixCoreEnums.ViewModeEnum.ModifyXperios
                             ' visible logic
                             If (Me.ServiceType_InvoiceFrequency = "") Then
                                 ' Empty and Nothing both land here, because VB compares Nothing
@@ -1159,8 +1159,8 @@ Partial Public Class ActivityPlanViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' run default logic
                     Select Case Me.ViewMode
-                        Case Tortenix.Xperios.Core.XperiosModelViewContainer.ViewModeEnum.CreateXperios OrElse
-                            Tortenix.Xperios.Core.XperiosModelViewContainer.ViewModeEnum.ModifyXperios
+                        Case TortenixCoreEnums.ViewModeEnum.CreateXperios OrElse
+                            TortenixCoreEnums.ViewModeEnum.ModifyXperios
                             ' visible logic
 
                             visible = True
@@ -1216,8 +1216,8 @@ Partial Public Class ActivityPlanViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' run default logic
                     Select Case Me.ViewMode
-                        Case Tortenix.Xperios.Core.XperiosModelViewContainer.ViewModeEnum.CreateXperios OrElse
-                            Tortenix.Xperios.Core.XperiosModelViewContainer.ViewModeEnum.ModifyXperios
+                        Case TortenixCoreEnums.ViewModeEnum.CreateXperios OrElse
+                            TortenixCoreEnums.ViewModeEnum.ModifyXperios
                             ' visible logic
 
                             visible = True
@@ -1273,8 +1273,8 @@ Partial Public Class ActivityPlanViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' run default logic
                     Select Case Me.ViewMode
-                        Case Tortenix.Xperios.Core.XperiosModelViewContainer.ViewModeEnum.CreateXperios OrElse
-                            Tortenix.Xperios.Core.XperiosModelViewContainer.ViewModeEnum.ModifyXperios
+                        Case TortenixCoreEnums.ViewModeEnum.CreateXperios OrElse
+                            TortenixCoreEnums.ViewModeEnum.ModifyXperios
                             ' visible logic
 
                             visible = True

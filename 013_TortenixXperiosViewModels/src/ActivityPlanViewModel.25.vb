@@ -14,7 +14,7 @@ Partial Public Class ActivityPlanViewModel
 
 			If Rtn.Success = False Then
 				'shows error message
-				ViewModels.BaseViewModel.DisplayErrorMessage("Get Pupil List", Rtn.ErrorContext)
+				Tortenix.Core.ViewModels.BaseViewModel.DisplayErrorMessage("Get Pupil List", Rtn.ErrorContext)
 
 				'return if failed
 				Return Rtn.ToServerReplyContext
@@ -34,7 +34,7 @@ Partial Public Class ActivityPlanViewModel
 		If ItemModel Is Nothing Then
 			Dim Rtn As ServerReplyContext = Await EnsureItemLoadedAsync()
 			If Rtn.Success = False Then
-				ViewModels.BaseViewModel.DisplayErrorMessage("Get Activity Plan", Rtn.ErrorContext)
+				Tortenix.Core.ViewModels.BaseViewModel.DisplayErrorMessage("Get Activity Plan", Rtn.ErrorContext)
 				Exit Function
 			End If
 		End If

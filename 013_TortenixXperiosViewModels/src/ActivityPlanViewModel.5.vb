@@ -35,7 +35,7 @@ Partial Public Class ActivityPlanViewModel
         Get
             ' In design mode a fixed sample value is returned, so the designer can render
             ' without a loaded audition.
-            If Global.Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then : Return 1
+            If Bootstrapper.IsDesignMode Then : Return 1
             Else : Return Audition_AuditionLK?.AgeTo
             End If
         End Get
@@ -69,7 +69,7 @@ Partial Public Class ActivityPlanViewModel
     <VSEditor("tblAudition", "Cost")>
     Public ReadOnly Property Audition_Cost As Decimal
         Get
-            If Global.Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then : Return 1
+            If Bootstrapper.IsDesignMode Then : Return 1
             Else : Return Audition_AuditionLK?.Cost
             End If
         End Get
@@ -120,7 +120,7 @@ Partial Public Class ActivityPlanViewModel
     <VSEditor("tblAudition", "LedgerCode")>
     Public ReadOnly Property Audition_LedgerCode As Guid
         Get
-            If Global.Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then : Return Guid.Parse("00000000-0000-0000-0000-000000000000")
+            If Bootstrapper.IsDesignMode Then : Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else : Return Audition_AuditionLK?.LedgerCode
             End If
         End Get
@@ -154,7 +154,7 @@ Partial Public Class ActivityPlanViewModel
     <VSEditor("tblAudition", "AuditionStatus", MaxLength:=1)>
     Public ReadOnly Property Audition_AuditionStatus As String
         Get
-            If Global.Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then : Return "L"
+            If Bootstrapper.IsDesignMode Then : Return "L"
             Else : Return Audition_AuditionLK?.AuditionStatus
             End If
         End Get
@@ -242,7 +242,7 @@ Partial Public Class ActivityPlanViewModel
     <VSEditor("tblAudition", "VATCode")>
     Public ReadOnly Property Audition_VATCode As Guid
         Get
-            If Global.Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then : Return Guid.Parse("00000000-0000-0000-0000-000000000000")
+            If Bootstrapper.IsDesignMode Then : Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else : Return Audition_AuditionLK?.VATCode
             End If
         End Get
@@ -271,7 +271,7 @@ Partial Public Class ActivityPlanViewModel
     <VSEditor("tblAudition", "AdditionalInformationForm")>
     Public ReadOnly Property Audition_AdditionalInformationForm As Guid?
         Get
-            If Global.Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then : Return Guid.Parse("00000000-0000-0000-0000-000000000000")
+            If Bootstrapper.IsDesignMode Then : Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else : Return Audition_AuditionLK?.AdditionalInformationForm
             End If
         End Get
@@ -307,7 +307,7 @@ Partial Public Class ActivityPlanViewModel
     <VSEditor("tblAudition", "EvidenceRequired")>
     Public ReadOnly Property Audition_EvidenceRequired As Integer
         Get
-            If Global.Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then : Return 0
+            If Bootstrapper.IsDesignMode Then : Return 0
             Else : Return Audition_AuditionLK?.EvidenceRequired
             End If
         End Get
@@ -386,7 +386,7 @@ Partial Public Class ActivityPlanViewModel
     <VSEditor("tblAudition", "EvidenceDsc", MaxLength:=10000)>
     Public ReadOnly Property Audition_EvidenceDsc As String
         Get
-            If Global.Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then : Return "(EvidenceDsc Value)"
+            If Bootstrapper.IsDesignMode Then : Return "(EvidenceDsc Value)"
             Else : Return Audition_AuditionLK?.EvidenceDsc
             End If
         End Get
@@ -423,7 +423,7 @@ Partial Public Class ActivityPlanViewModel
     <VSEditor("tblAudition", "RequestExperience")>
     Public ReadOnly Property Audition_RequestExperience As Boolean
         Get
-            If Global.Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then : Return False
+            If Bootstrapper.IsDesignMode Then : Return False
             Else : Return Audition_AuditionLK?.RequestExperience
             End If
         End Get
@@ -453,7 +453,7 @@ Partial Public Class ActivityPlanViewModel
     <VSEditor("tblAudition", "RequestReason")>
     Public ReadOnly Property Audition_RequestReason As Boolean
         Get
-            If Global.Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then : Return False
+            If Bootstrapper.IsDesignMode Then : Return False
             Else : Return Audition_AuditionLK?.RequestReason
             End If
         End Get
@@ -482,7 +482,7 @@ Partial Public Class ActivityPlanViewModel
     <VSEditor("tblAudition", "OpenDate")>
     Public ReadOnly Property Audition_OpenDate As DateTime
         Get
-            If Global.Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then : Return "01-Jan-2000"
+            If Bootstrapper.IsDesignMode Then : Return "01-Jan-2000"
             Else : Return Audition_AuditionLK?.OpenDate
             End If
         End Get
@@ -530,7 +530,7 @@ Partial Public Class ActivityPlanViewModel
     <VSEditor("tblAudition", "CloseDate")>
     Public ReadOnly Property Audition_CloseDate As DateTime
         Get
-            If Global.Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then : Return "01-Jan-2000"
+            If Bootstrapper.IsDesignMode Then : Return "01-Jan-2000"
             Else : Return Audition_AuditionLK?.CloseDate
             End If
         End Get
@@ -575,7 +575,7 @@ Partial Public Class ActivityPlanViewModel
     <VSEditor("tblAudition", "CourseStartDate")>
     Public ReadOnly Property Audition_CourseStartDate As DateTime?
         Get
-            If Global.Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then : Return "01-Jan-2000"
+            If Bootstrapper.IsDesignMode Then : Return "01-Jan-2000"
             Else : Return Audition_AuditionLK?.CourseStartDate
             End If
         End Get
@@ -626,7 +626,7 @@ Partial Public Class ActivityPlanViewModel
     <VSEditor("tblAudition", "AuditionResultForm")>
     Public ReadOnly Property Audition_AuditionResultForm As Guid?
         Get
-            If Global.Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then : Return Guid.Parse("00000000-0000-0000-0000-000000000000")
+            If Bootstrapper.IsDesignMode Then : Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else : Return Audition_AuditionLK?.AuditionResultForm
             End If
         End Get
@@ -662,7 +662,7 @@ Partial Public Class ActivityPlanViewModel
     <VSEditor("tblAudition", "ImageExists")>
     Public ReadOnly Property Audition_ImageExists As Boolean
         Get
-            If Global.Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then : Return False
+            If Bootstrapper.IsDesignMode Then : Return False
             Else : Return Audition_AuditionLK?.ImageExists
             End If
         End Get
@@ -693,7 +693,7 @@ Partial Public Class ActivityPlanViewModel
         Get
             ' This returns Nothing when no audition lookup is loaded. The _Visible check
             ' treats that the same as an empty string.
-            If Global.Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then : Return "(Tags Value)"
+            If Bootstrapper.IsDesignMode Then : Return "(Tags Value)"
             Else : Return Audition_AuditionLK?.Tags
             End If
         End Get
@@ -764,7 +764,7 @@ Partial Public Class ActivityPlanViewModel
     <VSEditor("tblContact", "ContactName", MaxLength:=100)>
     Public ReadOnly Property CentreID_ContactName As String
         Get
-            If Global.Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then : Return "(ContactName Value)"
+            If Bootstrapper.IsDesignMode Then : Return "(ContactName Value)"
             Else : Return CentreID_CentreLK?.ContactName
             End If
         End Get
@@ -807,7 +807,7 @@ Partial Public Class ActivityPlanViewModel
         Get
             ' Area is already nullable, so when CentreID_CentreLK is Nothing this returns
             ' Nothing rather than a default Guid.
-            If Global.Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then : Return Guid.Parse("00000000-0000-0000-0000-000000000000")
+            If Bootstrapper.IsDesignMode Then : Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else : Return CentreID_CentreLK?.Area
             End If
         End Get

@@ -38,7 +38,7 @@ Public Class ActivityRate_SelectByProspectusItemViewModel
     Public Property ActivityRate As System.Nullable(Of System.Guid)
         Get
             ' In design mode ItemModel is never read.
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
                 ' Returns Nothing before ItemModel is assigned, so bindings show an empty
@@ -86,7 +86,7 @@ Public Class ActivityRate_SelectByProspectusItemViewModel
         Get
             Dim lbl As String = ""
             If UserGetLabelDsc("ActivityRate", lbl) = False Then
-                lbl = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ActivityRate", "Activity Rate")
+                lbl = XperiosLanguage.GetLanguageString("ActivityRate", "Activity Rate")
             End If
             Return lbl
         End Get
@@ -150,7 +150,7 @@ Public Class ActivityRate_SelectByProspectusItemViewModel
             Dim tp As String = Me.UserDefinedToolTip("ActivityRate")
             ' An empty user tooltip counts as unset and falls back to the language string.
             If tp = "" Then
-                tp = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ActivityRate_ToolTip", "Enter Activity Rate")
+                tp = XperiosLanguage.GetLanguageString("ActivityRate_ToolTip", "Enter Activity Rate")
             End If
             Return tp
         End Get
@@ -161,7 +161,7 @@ Public Class ActivityRate_SelectByProspectusItemViewModel
     <Tortenix.Xperios.Core.VSEditor("", "ActivityRateDsc", MaxLength:=500)>
     Public Property ActivityRateDsc As String
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "(ActivityRateDsc Value)"
             Else
                 If ItemModel Is Nothing Then
@@ -201,7 +201,7 @@ Public Class ActivityRate_SelectByProspectusItemViewModel
         Get
             Dim lbl As String = ""
             If UserGetLabelDsc("ActivityRateDsc", lbl) = False Then
-                lbl = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ActivityRateDsc", "Activity Rate")
+                lbl = XperiosLanguage.GetLanguageString("ActivityRateDsc", "Activity Rate")
             End If
             Return lbl
         End Get
@@ -244,7 +244,7 @@ Public Class ActivityRate_SelectByProspectusItemViewModel
             Dim tp As String = Me.UserDefinedToolTip("ActivityRateDsc")
             If tp = "" Then
                 ' This fallback text is the same as the ActivityRate tooltip.
-                tp = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ActivityRateDsc_ToolTip", "Enter Activity Rate")
+                tp = XperiosLanguage.GetLanguageString("ActivityRateDsc_ToolTip", "Enter Activity Rate")
             End If
             Return tp
         End Get
@@ -270,7 +270,7 @@ Public Class ActivityRate_SelectByProspectusItemViewModel
     Public Sub New(ParentCollection As ActivityRate_SelectByProspectusItemViewModelCollection, Attach As Boolean)
         MyBase.New()
         ' In design mode the row gets no parent, is not attached and is not added to any list.
-        If Not Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+        If Not Bootstrapper.IsDesignMode Then
             Me.ParentListCollection = ParentCollection
             Me.Attached = Attach
             If Attach Then

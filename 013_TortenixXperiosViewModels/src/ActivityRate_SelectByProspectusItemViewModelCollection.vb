@@ -46,7 +46,7 @@ Public Class ActivityRate_SelectByProspectusItemViewModelCollection
         Get
             Dim lbl As String = ""
             If UserGetLabelDsc("ActivityRate", lbl) = False Then
-                lbl = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ActivityRate", "Activity Rate")
+                lbl = XperiosLanguage.GetLanguageString("ActivityRate", "Activity Rate")
             End If
             Return lbl
         End Get
@@ -61,7 +61,7 @@ Public Class ActivityRate_SelectByProspectusItemViewModelCollection
             If UserGetLabelDsc("ActivityRateDsc", lbl) = False Then
                 ' The fallback text matches the ActivityRate column, so both headings read
                 ' "Activity Rate" unless a user label or language string overrides one.
-                lbl = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ActivityRateDsc", "Activity Rate")
+                lbl = XperiosLanguage.GetLanguageString("ActivityRateDsc", "Activity Rate")
             End If
             Return lbl
         End Get

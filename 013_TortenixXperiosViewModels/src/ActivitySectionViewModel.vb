@@ -19,7 +19,7 @@ Inherits RecordCardBaseViewModel(Of ActivitySectionModel)
 		Get
 			'Must use full reference to Bootstrapper otherwise we get circular dependency
 
-			if tortenix.xperios.Viewmodels.Bootstrapper.IsDesignMode  Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
+			if Bootstrapper.IsDesignMode  Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
 			If ItemModel IsNot Nothing Then Return ItemModel.ActivitySection
 			' Without a loaded record the value comes from the lookup's "ID" value. With
 			' neither, Return Nothing gives Guid.Empty.
@@ -86,7 +86,7 @@ Inherits RecordCardBaseViewModel(Of ActivitySectionModel)
 		Get
 			'Must use full reference to Bootstrapper otherwise we get circular dependency
 
-			if tortenix.xperios.Viewmodels.Bootstrapper.IsDesignMode  Then Return "(ActivitySectionDsc Value)"
+			if Bootstrapper.IsDesignMode  Then Return "(ActivitySectionDsc Value)"
 			If ItemModel IsNot Nothing Then Return ItemModel.ActivitySectionDsc
 			If LKActivitySectionViewModel IsNot Nothing Then Return LKActivitySectionViewModel.GetValue(Of String)("ActivitySectionDsc")
 			Return Nothing
@@ -150,7 +150,7 @@ Inherits RecordCardBaseViewModel(Of ActivitySectionModel)
 		Get
 			'Must use full reference to Bootstrapper otherwise we get circular dependency
 
-			if tortenix.xperios.Viewmodels.Bootstrapper.IsDesignMode  Then Return "(ActivitySectionNarrative Value)"
+			if Bootstrapper.IsDesignMode  Then Return "(ActivitySectionNarrative Value)"
 			If ItemModel IsNot Nothing Then Return ItemModel.ActivitySectionNarrative
 			If LKActivitySectionViewModel IsNot Nothing Then Return LKActivitySectionViewModel.GetValue(Of String)("ActivitySectionNarrative")
 			Return Nothing

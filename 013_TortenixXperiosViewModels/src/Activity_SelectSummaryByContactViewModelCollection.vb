@@ -55,7 +55,7 @@ Public Class Activity_SelectSummaryByContactViewModelCollection : Inherits ViewM
             Dim sLabelDsc As String = ""
 
             If Me.UserGetLabelDsc("AcademicYear", sLabelDsc) = False Then
-                sLabelDsc = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("AcademicYear", "Academic Year")
+                sLabelDsc = XperiosLanguage.GetLanguageString("AcademicYear", "Academic Year")
             End If
 
             Return sLabelDsc
@@ -66,7 +66,7 @@ Public Class Activity_SelectSummaryByContactViewModelCollection : Inherits ViewM
             Dim sLabelDsc As String = ""
 
             If Me.UserGetLabelDsc("AcademicYearNo", sLabelDsc) = False Then
-                sLabelDsc = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("AcademicYearNo", "Academic Year No")
+                sLabelDsc = XperiosLanguage.GetLanguageString("AcademicYearNo", "Academic Year No")
             End If
 
             Return sLabelDsc
@@ -77,7 +77,7 @@ Public Class Activity_SelectSummaryByContactViewModelCollection : Inherits ViewM
             Dim sLabelDsc As String = ""
 
             If Me.UserGetLabelDsc("AcceptedDate", sLabelDsc) = False Then
-                sLabelDsc = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("AcceptedDate", "Accepted Date")
+                sLabelDsc = XperiosLanguage.GetLanguageString("AcceptedDate", "Accepted Date")
             End If
 
             Return sLabelDsc
@@ -92,7 +92,7 @@ Public Class Activity_SelectSummaryByContactViewModelCollection : Inherits ViewM
             Dim sLabelDsc As String = ""
 
             If Me.UserGetLabelDsc("ActivityDsc", sLabelDsc) = False Then
-                sLabelDsc = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ActivityDsc", "Activity")
+                sLabelDsc = XperiosLanguage.GetLanguageString("ActivityDsc", "Activity")
             End If
 
             Return sLabelDsc
@@ -103,7 +103,7 @@ Public Class Activity_SelectSummaryByContactViewModelCollection : Inherits ViewM
             Dim sLabelDsc As String = ""
 
             If Me.UserGetLabelDsc("ActivityEndDate", sLabelDsc) = False Then
-                sLabelDsc = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ActivityEndDate", "Activity End Date")
+                sLabelDsc = XperiosLanguage.GetLanguageString("ActivityEndDate", "Activity End Date")
             End If
 
             Return sLabelDsc
@@ -114,7 +114,7 @@ Public Class Activity_SelectSummaryByContactViewModelCollection : Inherits ViewM
             Dim sLabelDsc As String = ""
 
             If Me.UserGetLabelDsc("ActivityID", sLabelDsc) = False Then
-                sLabelDsc = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ActivityID", "Activity ID")
+                sLabelDsc = XperiosLanguage.GetLanguageString("ActivityID", "Activity ID")
             End If
 
             Return sLabelDsc
@@ -125,7 +125,7 @@ Public Class Activity_SelectSummaryByContactViewModelCollection : Inherits ViewM
             Dim sLabelDsc As String = ""
 
             If Me.UserGetLabelDsc("ActivityStartDate", sLabelDsc) = False Then
-                sLabelDsc = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ActivityStartDate", "Activity Start Date")
+                sLabelDsc = XperiosLanguage.GetLanguageString("ActivityStartDate", "Activity Start Date")
             End If
 
             Return sLabelDsc
@@ -136,7 +136,7 @@ Public Class Activity_SelectSummaryByContactViewModelCollection : Inherits ViewM
             Dim sLabelDsc As String = ""
 
             If Me.UserGetLabelDsc("ActivityStatus", sLabelDsc) = False Then
-                sLabelDsc = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ActivityStatus", "Activity Status")
+                sLabelDsc = XperiosLanguage.GetLanguageString("ActivityStatus", "Activity Status")
             End If
 
             Return sLabelDsc
@@ -147,7 +147,7 @@ Public Class Activity_SelectSummaryByContactViewModelCollection : Inherits ViewM
             Dim sLabelDsc As String = ""
 
             If Me.UserGetLabelDsc("ActivityType", sLabelDsc) = False Then
-                sLabelDsc = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ActivityType", "Activity Type")
+                sLabelDsc = XperiosLanguage.GetLanguageString("ActivityType", "Activity Type")
             End If
 
             Return sLabelDsc
@@ -158,7 +158,7 @@ Public Class Activity_SelectSummaryByContactViewModelCollection : Inherits ViewM
             Dim sLabelDsc As String = ""
 
             If Me.UserGetLabelDsc("AllowRequestModification", sLabelDsc) = False Then
-                sLabelDsc = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("AllowRequestModification", "Allow Request Modification")
+                sLabelDsc = XperiosLanguage.GetLanguageString("AllowRequestModification", "Allow Request Modification")
             End If
 
             Return sLabelDsc
@@ -169,7 +169,7 @@ Public Class Activity_SelectSummaryByContactViewModelCollection : Inherits ViewM
             Dim sLabelDsc As String = ""
 
             If Me.UserGetLabelDsc("AllowRequestWithdrawal", sLabelDsc) = False Then
-                sLabelDsc = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("AllowRequestWithdrawal", "Allow Request Withdrawal")
+                sLabelDsc = XperiosLanguage.GetLanguageString("AllowRequestWithdrawal", "Allow Request Withdrawal")
             End If
 
             Return sLabelDsc
@@ -180,7 +180,7 @@ Public Class Activity_SelectSummaryByContactViewModelCollection : Inherits ViewM
             Dim sLabelDsc As String = ""
 
             If Me.UserGetLabelDsc("ApplicantsRequireApproval", sLabelDsc) = False Then
-                sLabelDsc = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ApplicantsRequireApproval", "Applicants Require Approval")
+                sLabelDsc = XperiosLanguage.GetLanguageString("ApplicantsRequireApproval", "Applicants Require Approval")
             End If
 
             Return sLabelDsc
@@ -191,7 +191,7 @@ Public Class Activity_SelectSummaryByContactViewModelCollection : Inherits ViewM
             Dim sLabelDsc As String = ""
 
             If Me.UserGetLabelDsc("ApplicationDateTime", sLabelDsc) = False Then
-                sLabelDsc = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ApplicationDateTime", "Application Date Time")
+                sLabelDsc = XperiosLanguage.GetLanguageString("ApplicationDateTime", "Application Date Time")
             End If
 
             Return sLabelDsc
@@ -202,7 +202,7 @@ Public Class Activity_SelectSummaryByContactViewModelCollection : Inherits ViewM
             Dim sLabelDsc As String = ""
 
             If Me.UserGetLabelDsc("ApplicationRef", sLabelDsc) = False Then
-                sLabelDsc = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ApplicationRef", "Application Ref")
+                sLabelDsc = XperiosLanguage.GetLanguageString("ApplicationRef", "Application Ref")
             End If
 
             Return sLabelDsc
@@ -213,7 +213,7 @@ Public Class Activity_SelectSummaryByContactViewModelCollection : Inherits ViewM
             Dim sLabelDsc As String = ""
 
             If Me.UserGetLabelDsc("AssociatedHireID", sLabelDsc) = False Then
-                sLabelDsc = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("AssociatedHireID", "Associated Hire ID")
+                sLabelDsc = XperiosLanguage.GetLanguageString("AssociatedHireID", "Associated Hire ID")
             End If
 
             Return sLabelDsc
@@ -224,7 +224,7 @@ Public Class Activity_SelectSummaryByContactViewModelCollection : Inherits ViewM
             Dim sLabelDsc As String = ""
 
             If Me.UserGetLabelDsc("Booker", sLabelDsc) = False Then
-                sLabelDsc = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("Booker", "Booker")
+                sLabelDsc = XperiosLanguage.GetLanguageString("Booker", "Booker")
             End If
 
             Return sLabelDsc
@@ -235,7 +235,7 @@ Public Class Activity_SelectSummaryByContactViewModelCollection : Inherits ViewM
             Dim sLabelDsc As String = ""
 
             If Me.UserGetLabelDsc("ContactID", sLabelDsc) = False Then
-                sLabelDsc = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ContactID", "Contact ID")
+                sLabelDsc = XperiosLanguage.GetLanguageString("ContactID", "Contact ID")
             End If
 
             Return sLabelDsc
@@ -246,7 +246,7 @@ Public Class Activity_SelectSummaryByContactViewModelCollection : Inherits ViewM
             Dim sLabelDsc As String = ""
 
             If Me.UserGetLabelDsc("Debtor", sLabelDsc) = False Then
-                sLabelDsc = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("Debtor", "Debtor")
+                sLabelDsc = XperiosLanguage.GetLanguageString("Debtor", "Debtor")
             End If
 
             Return sLabelDsc
@@ -257,7 +257,7 @@ Public Class Activity_SelectSummaryByContactViewModelCollection : Inherits ViewM
             Dim sLabelDsc As String = ""
 
             If Me.UserGetLabelDsc("Duration", sLabelDsc) = False Then
-                sLabelDsc = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("Duration", "Duration")
+                sLabelDsc = XperiosLanguage.GetLanguageString("Duration", "Duration")
             End If
 
             Return sLabelDsc
@@ -268,7 +268,7 @@ Public Class Activity_SelectSummaryByContactViewModelCollection : Inherits ViewM
             Dim sLabelDsc As String = ""
 
             If Me.UserGetLabelDsc("EndDate", sLabelDsc) = False Then
-                sLabelDsc = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("EndDate", "End Date")
+                sLabelDsc = XperiosLanguage.GetLanguageString("EndDate", "End Date")
             End If
 
             Return sLabelDsc
@@ -279,7 +279,7 @@ Public Class Activity_SelectSummaryByContactViewModelCollection : Inherits ViewM
             Dim sLabelDsc As String = ""
 
             If Me.UserGetLabelDsc("EvidenceRequired", sLabelDsc) = False Then
-                sLabelDsc = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("EvidenceRequired", "Evidence Required")
+                sLabelDsc = XperiosLanguage.GetLanguageString("EvidenceRequired", "Evidence Required")
             End If
 
             Return sLabelDsc
@@ -290,7 +290,7 @@ Public Class Activity_SelectSummaryByContactViewModelCollection : Inherits ViewM
             Dim sLabelDsc As String = ""
 
             If Me.UserGetLabelDsc("HireAvailable", sLabelDsc) = False Then
-                sLabelDsc = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("HireAvailable", "Hire Available")
+                sLabelDsc = XperiosLanguage.GetLanguageString("HireAvailable", "Hire Available")
             End If
 
             Return sLabelDsc
@@ -301,7 +301,7 @@ Public Class Activity_SelectSummaryByContactViewModelCollection : Inherits ViewM
             Dim sLabelDsc As String = ""
 
             If Me.UserGetLabelDsc("InvoiceTransID", sLabelDsc) = False Then
-                sLabelDsc = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("InvoiceTransID", "Invoice Trans ID")
+                sLabelDsc = XperiosLanguage.GetLanguageString("InvoiceTransID", "Invoice Trans ID")
             End If
 
             Return sLabelDsc
@@ -312,7 +312,7 @@ Public Class Activity_SelectSummaryByContactViewModelCollection : Inherits ViewM
             Dim sLabelDsc As String = ""
 
             If Me.UserGetLabelDsc("LeaveReasonInfo", sLabelDsc) = False Then
-                sLabelDsc = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("LeaveReasonInfo", "Leave Reason Info")
+                sLabelDsc = XperiosLanguage.GetLanguageString("LeaveReasonInfo", "Leave Reason Info")
             End If
 
             Return sLabelDsc
@@ -323,7 +323,7 @@ Public Class Activity_SelectSummaryByContactViewModelCollection : Inherits ViewM
             Dim sLabelDsc As String = ""
 
             If Me.UserGetLabelDsc("ParentArchive", sLabelDsc) = False Then
-                sLabelDsc = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ParentArchive", "Parent Archive")
+                sLabelDsc = XperiosLanguage.GetLanguageString("ParentArchive", "Parent Archive")
             End If
 
             Return sLabelDsc
@@ -334,7 +334,7 @@ Public Class Activity_SelectSummaryByContactViewModelCollection : Inherits ViewM
             Dim sLabelDsc As String = ""
 
             If Me.UserGetLabelDsc("ParentStatus", sLabelDsc) = False Then
-                sLabelDsc = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ParentStatus", "Parent Status")
+                sLabelDsc = XperiosLanguage.GetLanguageString("ParentStatus", "Parent Status")
             End If
 
             Return sLabelDsc
@@ -345,7 +345,7 @@ Public Class Activity_SelectSummaryByContactViewModelCollection : Inherits ViewM
             Dim sLabelDsc As String = ""
 
             If Me.UserGetLabelDsc("PupilFirstName", sLabelDsc) = False Then
-                sLabelDsc = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("PupilFirstName", "Pupil First Name")
+                sLabelDsc = XperiosLanguage.GetLanguageString("PupilFirstName", "Pupil First Name")
             End If
 
             Return sLabelDsc
@@ -356,7 +356,7 @@ Public Class Activity_SelectSummaryByContactViewModelCollection : Inherits ViewM
             Dim sLabelDsc As String = ""
 
             If Me.UserGetLabelDsc("PupilID", sLabelDsc) = False Then
-                sLabelDsc = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("PupilID", "Pupil ID")
+                sLabelDsc = XperiosLanguage.GetLanguageString("PupilID", "Pupil ID")
             End If
 
             Return sLabelDsc
@@ -367,7 +367,7 @@ Public Class Activity_SelectSummaryByContactViewModelCollection : Inherits ViewM
             Dim sLabelDsc As String = ""
 
             If Me.UserGetLabelDsc("PupilLastName", sLabelDsc) = False Then
-                sLabelDsc = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("PupilLastName", "Pupil Last Name")
+                sLabelDsc = XperiosLanguage.GetLanguageString("PupilLastName", "Pupil Last Name")
             End If
 
             Return sLabelDsc
@@ -378,7 +378,7 @@ Public Class Activity_SelectSummaryByContactViewModelCollection : Inherits ViewM
             Dim sLabelDsc As String = ""
 
             If Me.UserGetLabelDsc("Remission", sLabelDsc) = False Then
-                sLabelDsc = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("Remission", "Remission")
+                sLabelDsc = XperiosLanguage.GetLanguageString("Remission", "Remission")
             End If
 
             Return sLabelDsc
@@ -389,7 +389,7 @@ Public Class Activity_SelectSummaryByContactViewModelCollection : Inherits ViewM
             Dim sLabelDsc As String = ""
 
             If Me.UserGetLabelDsc("ServiceType", sLabelDsc) = False Then
-                sLabelDsc = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ServiceType", "Service Type")
+                sLabelDsc = XperiosLanguage.GetLanguageString("ServiceType", "Service Type")
             End If
 
             Return sLabelDsc
@@ -400,7 +400,7 @@ Public Class Activity_SelectSummaryByContactViewModelCollection : Inherits ViewM
             Dim sLabelDsc As String = ""
 
             If Me.UserGetLabelDsc("ServiceTypeCategory", sLabelDsc) = False Then
-                sLabelDsc = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ServiceTypeCategory", "Service Type Category")
+                sLabelDsc = XperiosLanguage.GetLanguageString("ServiceTypeCategory", "Service Type Category")
             End If
 
             Return sLabelDsc
@@ -411,7 +411,7 @@ Public Class Activity_SelectSummaryByContactViewModelCollection : Inherits ViewM
             Dim sLabelDsc As String = ""
 
             If Me.UserGetLabelDsc("StartDate", sLabelDsc) = False Then
-                sLabelDsc = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("StartDate", "Start Date")
+                sLabelDsc = XperiosLanguage.GetLanguageString("StartDate", "Start Date")
             End If
 
             Return sLabelDsc
@@ -422,7 +422,7 @@ Public Class Activity_SelectSummaryByContactViewModelCollection : Inherits ViewM
             Dim sLabelDsc As String = ""
 
             If Me.UserGetLabelDsc("TeacherFirstName", sLabelDsc) = False Then
-                sLabelDsc = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("TeacherFirstName", "Teacher First Name")
+                sLabelDsc = XperiosLanguage.GetLanguageString("TeacherFirstName", "Teacher First Name")
             End If
 
             Return sLabelDsc
@@ -433,7 +433,7 @@ Public Class Activity_SelectSummaryByContactViewModelCollection : Inherits ViewM
             Dim sLabelDsc As String = ""
 
             If Me.UserGetLabelDsc("TeacherLastName", sLabelDsc) = False Then
-                sLabelDsc = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("TeacherLastName", "Teacher Last Name")
+                sLabelDsc = XperiosLanguage.GetLanguageString("TeacherLastName", "Teacher Last Name")
             End If
 
             Return sLabelDsc
@@ -444,7 +444,7 @@ Public Class Activity_SelectSummaryByContactViewModelCollection : Inherits ViewM
             Dim sLabelDsc As String = ""
 
             If Me.UserGetLabelDsc("TestIndicator", sLabelDsc) = False Then
-                sLabelDsc = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("TestIndicator", "Test Indicator")
+                sLabelDsc = XperiosLanguage.GetLanguageString("TestIndicator", "Test Indicator")
             End If
 
             Return sLabelDsc
@@ -455,7 +455,7 @@ Public Class Activity_SelectSummaryByContactViewModelCollection : Inherits ViewM
             Dim sLabelDsc As String = ""
 
             If Me.UserGetLabelDsc("TimeSlotInfo", sLabelDsc) = False Then
-                sLabelDsc = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("TimeSlotInfo", "Time Slot Info")
+                sLabelDsc = XperiosLanguage.GetLanguageString("TimeSlotInfo", "Time Slot Info")
             End If
 
             Return sLabelDsc
@@ -466,7 +466,7 @@ Public Class Activity_SelectSummaryByContactViewModelCollection : Inherits ViewM
             Dim sLabelDsc As String = ""
 
             If Me.UserGetLabelDsc("TransferredTo", sLabelDsc) = False Then
-                sLabelDsc = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("TransferredTo", "Transferred To")
+                sLabelDsc = XperiosLanguage.GetLanguageString("TransferredTo", "Transferred To")
             End If
 
             Return sLabelDsc
@@ -481,7 +481,7 @@ Public Class Activity_SelectSummaryByContactViewModelCollection : Inherits ViewM
             Dim sLabelDsc As String = ""
 
             If Me.UserGetLabelDsc("VenueDsc", sLabelDsc) = False Then
-                sLabelDsc = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("VenueDsc", "Venue")
+                sLabelDsc = XperiosLanguage.GetLanguageString("VenueDsc", "Venue")
             End If
 
             Return sLabelDsc

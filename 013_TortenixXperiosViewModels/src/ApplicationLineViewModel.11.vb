@@ -33,15 +33,15 @@ Partial Public Class ApplicationLineViewModel
         Get
             '0 = TORTENIX CORE DEV - Identifies whether the field is visible or not
             Select Case UserCodeCheckVisibility("LedgerCode")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckBox_False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckBox_False
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckBox_True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckBox_True
                     Return True
                 ' In ReadOnly mode a new record shows the field only when a ledger code is already
                 ' set. Edit and view modes always show it.
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckBox_True_ReadOnly
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckBox_True_ReadOnly
                     'Hide when the record is NEW
-                    If ViewMode <> Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Insert Then
+                    If ViewMode <> Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Insert Then
                         Return True
                     Else
                         Return LedgerCode.HasValue
@@ -72,7 +72,7 @@ Partial Public Class ApplicationLineViewModel
         Get
             ' Design mode returns placeholder text so the designer can render the field without a
             ' model.
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
                 Return "(LedgerCodeRef Value)"
             Else
                 If ItemModel IsNot Nothing Then
@@ -123,15 +123,15 @@ Partial Public Class ApplicationLineViewModel
         Get
             '0 = TORTENIX CORE DEV - Identifies whether the field is visible or not
             Select Case UserCodeCheckVisibility("LedgerCodeRef")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckBox_False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckBox_False
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckBox_True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckBox_True
                     Return True
                 ' In ReadOnly mode a new record shows the field only when it already holds text.
                 ' In VB, Nothing = "" is True for strings, so an unset reference counts as empty
                 ' and stays hidden.
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckBox_True_ReadOnly
-                    If ViewMode <> Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Insert Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckBox_True_ReadOnly
+                    If ViewMode <> Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Insert Then
                         Return True
                     Else
                         Return LedgerCodeRef <> ""
@@ -155,7 +155,7 @@ Partial Public Class ApplicationLineViewModel
 <Core.VSEditor("tblApplicationLine", "LinkedHireRemission")>
     Public Property LinkedHireRemission As Guid?
         Get
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
                 If ItemModel IsNot Nothing AndAlso ItemModel.LinkedHireRemission.HasValue Then
@@ -227,15 +227,15 @@ Partial Public Class ApplicationLineViewModel
         Get
             '0 = TORTENIX CORE DEV - Identifies whether the field is visible or not
             Select Case UserCodeCheckVisibility("LinkedHireRemission")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckBox_False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckBox_False
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckBox_True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckBox_True
                     Return True
                 ' In ReadOnly mode a new record shows the field only when a remission is already
                 ' linked, so an empty read-only field is not offered on insert.
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckBox_True_ReadOnly
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckBox_True_ReadOnly
                     'Hide when the record is NEW
-                    If ViewMode <> Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Insert Then
+                    If ViewMode <> Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Insert Then
                         Return True
                     Else
                         Return LinkedHireRemission.HasValue
@@ -272,7 +272,7 @@ Partial Public Class ApplicationLineViewModel
     Public Property LinkedHireRemissionAmt As Decimal
         Get
             ' Design mode shows 1 so the formatted currency field has something to render.
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
                 Return 1
             Else
                 If ItemModel IsNot Nothing Then
@@ -322,14 +322,14 @@ Partial Public Class ApplicationLineViewModel
         Get
             '0 = TORTENIX CORE DEV - Identifies whether the field is visible or not
             Select Case UserCodeCheckVisibility("LinkedHireRemissionAmt")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckBox_False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckBox_False
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckBox_True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckBox_True
                     Return True
                 ' In ReadOnly mode a new record shows the amount only when it is non-zero. A zero
                 ' amount, including one from a missing model, stays hidden on insert.
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckBox_True_ReadOnly
-                    If ViewMode <> Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Insert Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckBox_True_ReadOnly
+                    If ViewMode <> Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Insert Then
                         Return True
                     Else
                         Return LinkedHireRemissionAmt <> 0
@@ -353,7 +353,7 @@ Partial Public Class ApplicationLineViewModel
 <Core.VSEditor("tblApplicationLine", "LookedAfterChild")>
     Public Property LookedAfterChild As Boolean
         Get
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
                 Return False
             Else
                 If ItemModel IsNot Nothing Then
@@ -400,14 +400,14 @@ Partial Public Class ApplicationLineViewModel
         Get
             '0 = TORTENIX CORE DEV - Identifies whether the field is visible or not
             Select Case UserCodeCheckVisibility("LookedAfterChild")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckBox_False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckBox_False
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckBox_True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckBox_True
                     Return True
                 ' Both branches return True, so in ReadOnly mode this flag shows in every view
                 ' mode, including insert.
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckBox_True_ReadOnly
-                    If ViewMode <> Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Insert Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckBox_True_ReadOnly
+                    If ViewMode <> Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Insert Then
                         Return True
                     Else
                         Return True
@@ -431,7 +431,7 @@ Partial Public Class ApplicationLineViewModel
 <Core.VSEditor("tblApplicationLine", "MedicalInformationForm")>
     Public Property MedicalInformationForm As Guid?
         Get
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
                 If ItemModel IsNot Nothing AndAlso ItemModel.MedicalInformationForm.HasValue Then
@@ -511,14 +511,14 @@ Partial Public Class ApplicationLineViewModel
         Get
             '0 = TORTENIX CORE DEV - Identifies whether the field is visible or not
             Select Case UserCodeCheckVisibility("MedicalInformationForm")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckBox_False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckBox_False
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckBox_True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckBox_True
                     Return True
                 ' In ReadOnly mode a new record shows the field only when a form is already set.
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckBox_True_ReadOnly
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckBox_True_ReadOnly
                     'Hide when the record is NEW
-                    If ViewMode <> Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Insert Then
+                    If ViewMode <> Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Insert Then
                         Return True
                     Else
                         Return MedicalInformationForm.HasValue
@@ -554,7 +554,7 @@ Partial Public Class ApplicationLineViewModel
 <Core.VSEditor("tblApplicationLine", "MedicalInformationXML", MaxLength:=10000)>
     Public Property MedicalInformationXML As String
         Get
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
                 Return "(MedicalInformationXML Value)"
             Else
                 If ItemModel IsNot Nothing Then
@@ -603,14 +603,14 @@ Partial Public Class ApplicationLineViewModel
         Get
             '0 = TORTENIX CORE DEV - Identifies whether the field is visible or not
             Select Case UserCodeCheckVisibility("MedicalInformationXML")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckBox_False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckBox_False
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckBox_True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckBox_True
                     Return True
                 ' In ReadOnly mode a new record shows the XML only when it holds text. Nothing
                 ' compares equal to "" here, so it stays hidden.
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckBox_True_ReadOnly
-                    If ViewMode <> Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Insert Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckBox_True_ReadOnly
+                    If ViewMode <> Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Insert Then
                         Return True
                     Else
                         Return MedicalInformationXML <> ""
@@ -634,7 +634,7 @@ Partial Public Class ApplicationLineViewModel
 <Core.VSEditor("tblApplicationLine", "MedicalNotes", MaxLength:=10000)>
     Public Property MedicalNotes As String
         Get
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
                 Return "(MedicalNotes Value)"
             Else
                 If ItemModel IsNot Nothing Then
@@ -682,13 +682,13 @@ Partial Public Class ApplicationLineViewModel
         Get
             '0 = TORTENIX CORE DEV - Identifies whether the field is visible or not
             Select Case UserCodeCheckVisibility("MedicalNotes")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckBox_False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckBox_False
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckBox_True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckBox_True
                     Return True
                 ' In ReadOnly mode a new record shows the notes only when they hold text.
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckBox_True_ReadOnly
-                    If ViewMode <> Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Insert Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckBox_True_ReadOnly
+                    If ViewMode <> Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Insert Then
                         Return True
                     Else
                         Return MedicalNotes <> ""
@@ -715,7 +715,7 @@ Partial Public Class ApplicationLineViewModel
 <Core.VSEditor("tblApplicationLine", "Mobile", MaxLength:=20)>
     Public Property Mobile As String
         Get
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
                 Return "(Mobile Value)"
             Else
                 If ItemModel IsNot Nothing Then
@@ -763,13 +763,13 @@ Partial Public Class ApplicationLineViewModel
         Get
             '0 = TORTENIX CORE DEV - Identifies whether the field is visible or not
             Select Case UserCodeCheckVisibility("Mobile")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckBox_False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckBox_False
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckBox_True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckBox_True
                     Return True
                 ' In ReadOnly mode a new record shows the number only when it holds text.
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckBox_True_ReadOnly
-                    If ViewMode <> Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Insert Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckBox_True_ReadOnly
+                    If ViewMode <> Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Insert Then
                         Return True
                     Else
                         Return Mobile <> ""
@@ -805,7 +805,7 @@ Partial Public Class ApplicationLineViewModel
 <Core.VSEditor("tblApplicationLine", "MultiDiscount")>
     Public Property MultiDiscount As Decimal
         Get
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
                 Return 1
             Else
                 If ItemModel IsNot Nothing Then

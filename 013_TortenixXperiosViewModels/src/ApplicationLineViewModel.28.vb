@@ -295,7 +295,7 @@ Partial Public Class ApplicationLineViewModel
 				Case TortenixCoreEnums.CheckVisibilityEnum.ModeDependent
 					' In Visual Basic a Nothing string equals "", so a missing form and an empty
 					' description both hide the field in View mode.
-					If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View AndAlso MedicalInformationForm_TortenixFormDsc = "" Then
+					If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View AndAlso MedicalInformationForm_TortenixFormDsc = "" Then
 						Return False
 					Else
 						Return True
@@ -371,7 +371,7 @@ Partial Public Class ApplicationLineViewModel
 					' For an Integer, Nothing is 0, and the getter also yields 0 when no form is
 					' found. So in View mode the field is hidden both when no form is selected and
 					' when its type is 0.
-					If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View AndAlso Me.MedicalInformationForm_TortenixFormType = Nothing Then
+					If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View AndAlso Me.MedicalInformationForm_TortenixFormType = Nothing Then
 						Return False
 					Else
 						Return True
@@ -632,7 +632,7 @@ Partial Public Class ApplicationLineViewModel
 				Case TortenixCoreEnums.CheckVisibilityEnum.ModeDependent
 					' PupilNo compares against Nothing, which is 0 for an Integer. A missing pupil
 					' and a pupil number of 0 both hide the field in View mode.
-					If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View AndAlso PupilID_PupilNo = Nothing Then
+					If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View AndAlso PupilID_PupilNo = Nothing Then
 						Return False
 					Else
 						Return True
@@ -675,7 +675,7 @@ Partial Public Class ApplicationLineViewModel
 				Case TortenixCoreEnums.CheckVisibilityEnum.ModeDependent
 					' A Nothing or empty last name hides the field only in View mode. In other
 					' modes it stays visible so it can be filled in.
-					If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View AndAlso PupilID_LastName = "" Then
+					If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View AndAlso PupilID_LastName = "" Then
 						Return False
 					Else
 						Return True
@@ -718,7 +718,7 @@ Partial Public Class ApplicationLineViewModel
 				Case TortenixCoreEnums.CheckVisibilityEnum.ModeDependent
 					' Dietary needs are hidden in View mode when Nothing or empty, so an empty
 					' section is not shown.
-					If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View AndAlso PupilID_DietaryNeeds = "" Then
+					If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View AndAlso PupilID_DietaryNeeds = "" Then
 						Return False
 					Else
 						Return True

@@ -38,14 +38,14 @@ Partial Public Class ApplicationLineViewModel
             Select Case UserCodeCheckVisibility("ServiceType_OfferAcceptanceInfo")
                 ' An explicit False or True from user code forces the result whatever the view
                 ' mode or field value is.
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True : Return True
                 ' CheckProperty hands the decision to the built-in rule below.
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckProperty
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckProperty
                     ' Only Edit mode is treated specially. In every other view mode the field is
                     ' shown, even when it has no text.
                     Select Case ViewMode
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Edit
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Edit
                             ' In VB a string compared with "" is also equal when it is Nothing. So
                             ' a missing service type, or a blank text, hides the field in Edit
                             ' mode.
@@ -77,7 +77,7 @@ Partial Public Class ApplicationLineViewModel
         Get
             ' Design mode returns a fixed placeholder so the form designer can render the field
             ' without a loaded service type.
-            If Core.ViewModels.Bootstrapper.CheckIfApplicationIsInDesignMode Then Return "(WithdrawalEmailText Value)"
+            If Tortenix.Core.ViewModels.Bootstrapper.CheckIfApplicationIsInDesignMode Then Return "(WithdrawalEmailText Value)"
             ' The null-conditional read yields Nothing when no service type is linked. In Edit
             ' mode that hides the field through the empty-text rule in the _Visible property.
             Return ServiceType_ServiceTypeLK?.WithdrawalEmailText
@@ -97,11 +97,11 @@ Partial Public Class ApplicationLineViewModel
     Public ReadOnly Property ServiceType_WithdrawalEmailText_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("ServiceType_WithdrawalEmailText")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckProperty
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckProperty
                     Select Case ViewMode
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Edit
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Edit
                             ' Hidden in Edit mode when the text is empty or Nothing, for the same
                             ' reason as the offer acceptance info.
                             If ServiceType_WithdrawalEmailText = "" Then
@@ -123,7 +123,7 @@ Partial Public Class ApplicationLineViewModel
     <VSEditor("tblServiceType", "WithdrawalRequestText", MaxLength:=4000)>
     Public ReadOnly Property ServiceType_WithdrawalRequestText As String
         Get
-            If Core.ViewModels.Bootstrapper.CheckIfApplicationIsInDesignMode Then Return "(WithdrawalRequestText Value)"
+            If Tortenix.Core.ViewModels.Bootstrapper.CheckIfApplicationIsInDesignMode Then Return "(WithdrawalRequestText Value)"
             Return ServiceType_ServiceTypeLK?.WithdrawalRequestText
         End Get
     End Property
@@ -141,11 +141,11 @@ Partial Public Class ApplicationLineViewModel
     Public ReadOnly Property ServiceType_WithdrawalRequestText_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("ServiceType_WithdrawalRequestText")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckProperty
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckProperty
                     Select Case ViewMode
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Edit
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Edit
                             ' Hidden in Edit mode when the text is empty or Nothing.
                             If ServiceType_WithdrawalRequestText = "" Then
                                 Return False
@@ -168,7 +168,7 @@ Partial Public Class ApplicationLineViewModel
         Get
             ' The design-mode value is False, so designer previews show the option as switched
             ' off.
-            If Core.ViewModels.Bootstrapper.CheckIfApplicationIsInDesignMode Then Return False
+            If Tortenix.Core.ViewModels.Bootstrapper.CheckIfApplicationIsInDesignMode Then Return False
             Return ServiceType_ServiceTypeLK?.DirectPurchase
         End Get
     End Property
@@ -191,11 +191,11 @@ Partial Public Class ApplicationLineViewModel
     Public ReadOnly Property ServiceType_DirectPurchase_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("ServiceType_DirectPurchase")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckProperty
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckProperty
                     Select Case ViewMode
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Edit
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Edit
                             Return True
                         Case Else : Return True
                     End Select
@@ -214,7 +214,7 @@ Partial Public Class ApplicationLineViewModel
     <VSEditor("tblServiceType", "UseOfferProcess")>
     Public ReadOnly Property ServiceType_UseOfferProcess As Boolean
         Get
-            If Core.ViewModels.Bootstrapper.CheckIfApplicationIsInDesignMode Then Return False
+            If Tortenix.Core.ViewModels.Bootstrapper.CheckIfApplicationIsInDesignMode Then Return False
             Return ServiceType_ServiceTypeLK?.UseOfferProcess
         End Get
     End Property
@@ -232,11 +232,11 @@ Partial Public Class ApplicationLineViewModel
     Public ReadOnly Property ServiceType_UseOfferProcess_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("ServiceType_UseOfferProcess")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckProperty
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckProperty
                     Select Case ViewMode
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Edit
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Edit
                             Return True
                         Case Else : Return True
                     End Select
@@ -252,7 +252,7 @@ Partial Public Class ApplicationLineViewModel
     <VSEditor("tblServiceType", "ProgressSchedules")>
     Public ReadOnly Property ServiceType_ProgressSchedules As Boolean
         Get
-            If Core.ViewModels.Bootstrapper.CheckIfApplicationIsInDesignMode Then Return False
+            If Tortenix.Core.ViewModels.Bootstrapper.CheckIfApplicationIsInDesignMode Then Return False
             Return ServiceType_ServiceTypeLK?.ProgressSchedules
         End Get
     End Property
@@ -270,11 +270,11 @@ Partial Public Class ApplicationLineViewModel
     Public ReadOnly Property ServiceType_ProgressSchedules_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("ServiceType_ProgressSchedules")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckProperty
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckProperty
                     Select Case ViewMode
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Edit
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Edit
                             Return True
                         Case Else : Return True
                     End Select
@@ -293,7 +293,7 @@ Partial Public Class ApplicationLineViewModel
     <VSEditor("tblServiceType", "ProgressPupils")>
     Public ReadOnly Property ServiceType_ProgressPupils As Boolean
         Get
-            If Core.ViewModels.Bootstrapper.CheckIfApplicationIsInDesignMode Then Return False
+            If Tortenix.Core.ViewModels.Bootstrapper.CheckIfApplicationIsInDesignMode Then Return False
             Return ServiceType_ServiceTypeLK?.ProgressPupils
         End Get
     End Property
@@ -311,11 +311,11 @@ Partial Public Class ApplicationLineViewModel
     Public ReadOnly Property ServiceType_ProgressPupils_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("ServiceType_ProgressPupils")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckProperty
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckProperty
                     Select Case ViewMode
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Edit
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Edit
                             Return True
                         Case Else : Return True
                     End Select
@@ -331,7 +331,7 @@ Partial Public Class ApplicationLineViewModel
     <VSEditor("tblServiceType", "ProgressPupilsAutomatically")>
     Public ReadOnly Property ServiceType_ProgressPupilsAutomatically As Boolean
         Get
-            If Core.ViewModels.Bootstrapper.CheckIfApplicationIsInDesignMode Then Return False
+            If Tortenix.Core.ViewModels.Bootstrapper.CheckIfApplicationIsInDesignMode Then Return False
             Return ServiceType_ServiceTypeLK?.ProgressPupilsAutomatically
         End Get
     End Property
@@ -349,11 +349,11 @@ Partial Public Class ApplicationLineViewModel
     Public ReadOnly Property ServiceType_ProgressPupilsAutomatically_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("ServiceType_ProgressPupilsAutomatically")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckProperty
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckProperty
                     Select Case ViewMode
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Edit
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Edit
                             Return True
                         Case Else : Return True
                     End Select
@@ -372,7 +372,7 @@ Partial Public Class ApplicationLineViewModel
         Get
             ' The design-mode placeholder is 1 rather than 0, so the Edit-mode rule below keeps
             ' the field visible in the designer.
-            If Core.ViewModels.Bootstrapper.CheckIfApplicationIsInDesignMode Then Return 1
+            If Tortenix.Core.ViewModels.Bootstrapper.CheckIfApplicationIsInDesignMode Then Return 1
             Return ServiceType_ServiceTypeLK?.ProgressPupilsReminderPeriod
         End Get
     End Property
@@ -390,11 +390,11 @@ Partial Public Class ApplicationLineViewModel
     Public ReadOnly Property ServiceType_ProgressPupilsReminderPeriod_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("ServiceType_ProgressPupilsReminderPeriod")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckProperty
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckProperty
                     Select Case ViewMode
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Edit
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Edit
                             ' Zero counts as "not set" and hides the field in Edit mode. Any
                             ' nonzero period, for example 1, keeps it shown. Outside Edit mode the
                             ' field is shown even at zero.
@@ -421,7 +421,7 @@ Partial Public Class ApplicationLineViewModel
     <VSEditor("tblServiceType", "ProgressPupilsTimeLimit")>
     Public ReadOnly Property ServiceType_ProgressPupilsTimeLimit As Byte
         Get
-            If Core.ViewModels.Bootstrapper.CheckIfApplicationIsInDesignMode Then Return 1
+            If Tortenix.Core.ViewModels.Bootstrapper.CheckIfApplicationIsInDesignMode Then Return 1
             Return ServiceType_ServiceTypeLK?.ProgressPupilsTimeLimit
         End Get
     End Property
@@ -439,11 +439,11 @@ Partial Public Class ApplicationLineViewModel
     Public ReadOnly Property ServiceType_ProgressPupilsTimeLimit_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("ServiceType_ProgressPupilsTimeLimit")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckProperty
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckProperty
                     Select Case ViewMode
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Edit
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Edit
                             Return True
                         Case Else : Return True
                     End Select
@@ -459,7 +459,7 @@ Partial Public Class ApplicationLineViewModel
     <VSEditor("tblServiceType", "ShowSLAsByTerm")>
     Public ReadOnly Property ServiceType_ShowSLAsByTerm As Boolean
         Get
-            If Core.ViewModels.Bootstrapper.CheckIfApplicationIsInDesignMode Then Return False
+            If Tortenix.Core.ViewModels.Bootstrapper.CheckIfApplicationIsInDesignMode Then Return False
             Return ServiceType_ServiceTypeLK?.ShowSLAsByTerm
         End Get
     End Property
@@ -477,11 +477,11 @@ Partial Public Class ApplicationLineViewModel
     Public ReadOnly Property ServiceType_ShowSLAsByTerm_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("ServiceType_ShowSLAsByTerm")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckProperty
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckProperty
                     Select Case ViewMode
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Edit
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Edit
                             Return True
                         Case Else : Return True
                     End Select
@@ -499,7 +499,7 @@ Partial Public Class ApplicationLineViewModel
         Get
             ' A design-mode value of 1 has only bit 1 set, so the formatted text in the designer
             ' reads "Start ASAP".
-            If Core.ViewModels.Bootstrapper.CheckIfApplicationIsInDesignMode Then Return 1
+            If Tortenix.Core.ViewModels.Bootstrapper.CheckIfApplicationIsInDesignMode Then Return 1
             Return ServiceType_ServiceTypeLK?.StartDateOption
         End Get
     End Property
@@ -555,11 +555,11 @@ Partial Public Class ApplicationLineViewModel
     Public ReadOnly Property ServiceType_StartDateOption_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("ServiceType_StartDateOption")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckProperty
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckProperty
                     Select Case ViewMode
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Edit
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Edit
                             Return True
                         Case Else : Return True
                     End Select
@@ -575,9 +575,9 @@ Partial Public Class ApplicationLineViewModel
     Public ReadOnly Property ServiceType_StartDateOption_StartASAP_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("ServiceType_StartDateOption_StartASAP")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckProperty : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckProperty : Return True
                 Case Else : Return False
             End Select
         End Get
@@ -590,9 +590,9 @@ Partial Public Class ApplicationLineViewModel
     Public ReadOnly Property ServiceType_StartDateOption_StartNextHalfTerm_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("ServiceType_StartDateOption_StartNextHalfTerm")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckProperty : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckProperty : Return True
                 Case Else : Return False
             End Select
         End Get
@@ -601,9 +601,9 @@ Partial Public Class ApplicationLineViewModel
     Public ReadOnly Property ServiceType_StartDateOption_StartNextTerm_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("ServiceType_StartDateOption_StartNextTerm")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckProperty : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckProperty : Return True
                 Case Else : Return False
             End Select
         End Get
@@ -616,7 +616,7 @@ Partial Public Class ApplicationLineViewModel
     <VSEditor("tblServiceType", "StartDateOverrun")>
     Public ReadOnly Property ServiceType_StartDateOverrun As Byte
         Get
-            If Core.ViewModels.Bootstrapper.CheckIfApplicationIsInDesignMode Then Return 1
+            If Tortenix.Core.ViewModels.Bootstrapper.CheckIfApplicationIsInDesignMode Then Return 1
             Return ServiceType_ServiceTypeLK?.StartDateOverrun
         End Get
     End Property
@@ -634,11 +634,11 @@ Partial Public Class ApplicationLineViewModel
     Public ReadOnly Property ServiceType_StartDateOverrun_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("ServiceType_StartDateOverrun")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckProperty
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckProperty
                     Select Case ViewMode
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Edit
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Edit
                             Return True
                         Case Else : Return True
                     End Select
@@ -659,7 +659,7 @@ Partial Public Class ApplicationLineViewModel
         Get
             ' The design-mode code "T" formats as "Termly" and is not empty, so the field stays
             ' visible in the designer.
-            If Core.ViewModels.Bootstrapper.CheckIfApplicationIsInDesignMode Then Return "T"
+            If Tortenix.Core.ViewModels.Bootstrapper.CheckIfApplicationIsInDesignMode Then Return "T"
             Return ServiceType_ServiceTypeLK?.InvoiceFrequency
         End Get
     End Property
@@ -703,11 +703,11 @@ Partial Public Class ApplicationLineViewModel
     Public ReadOnly Property ServiceType_InvoiceFrequency_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("ServiceType_InvoiceFrequency")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckProperty
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckProperty
                     Select Case ViewMode
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Edit
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Edit
                             ' Nothing or "" hides the field in Edit mode. Because of the VB string
                             ' comparison, both cases hide it.
                             If ServiceType_InvoiceFrequency = "" Then
@@ -729,9 +729,9 @@ Partial Public Class ApplicationLineViewModel
     Public ReadOnly Property ServiceType_InvoiceFrequency_Termly_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("ServiceType_InvoiceFrequency_Termly")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckProperty : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckProperty : Return True
                 Case Else : Return False
             End Select
         End Get
@@ -740,9 +740,9 @@ Partial Public Class ApplicationLineViewModel
     Public ReadOnly Property ServiceType_InvoiceFrequency_Yearly_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("ServiceType_InvoiceFrequency_Yearly")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckProperty : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckProperty : Return True
                 Case Else : Return False
             End Select
         End Get
@@ -755,7 +755,7 @@ Partial Public Class ApplicationLineViewModel
     <VSEditor("tblServiceType", "AutoSchedule")>
     Public ReadOnly Property ServiceType_AutoSchedule As Boolean
         Get
-            If Core.ViewModels.Bootstrapper.CheckIfApplicationIsInDesignMode Then Return False
+            If Tortenix.Core.ViewModels.Bootstrapper.CheckIfApplicationIsInDesignMode Then Return False
             Return ServiceType_ServiceTypeLK?.AutoSchedule
         End Get
     End Property
@@ -773,11 +773,11 @@ Partial Public Class ApplicationLineViewModel
     Public ReadOnly Property ServiceType_AutoSchedule_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("ServiceType_AutoSchedule")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckProperty
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckProperty
                     Select Case ViewMode
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Edit
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Edit
                             Return True
                         Case Else : Return True
                     End Select
@@ -797,7 +797,7 @@ Partial Public Class ApplicationLineViewModel
     <VSEditor("tblServiceType", "ProgressPupilsDiscountsReApply")>
     Public ReadOnly Property ServiceType_ProgressPupilsDiscountsReApply As Boolean
         Get
-            If Core.ViewModels.Bootstrapper.CheckIfApplicationIsInDesignMode Then Return False
+            If Tortenix.Core.ViewModels.Bootstrapper.CheckIfApplicationIsInDesignMode Then Return False
             Return ServiceType_ServiceTypeLK?.ProgressPupilsDiscountsReApply
         End Get
     End Property
@@ -815,11 +815,11 @@ Partial Public Class ApplicationLineViewModel
     Public ReadOnly Property ServiceType_ProgressPupilsDiscountsReApply_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("ServiceType_ProgressPupilsDiscountsReApply")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckProperty
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckProperty
                     Select Case ViewMode
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Edit
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Edit
                             Return True
                         Case Else : Return True
                     End Select
@@ -840,7 +840,7 @@ Partial Public Class ApplicationLineViewModel
     <VSEditor("tblServiceType", "IncludeTimeInOfferEmails")>
     Public ReadOnly Property ServiceType_IncludeTimeInOfferEmails As Boolean
         Get
-            If Core.ViewModels.Bootstrapper.CheckIfApplicationIsInDesignMode Then Return False
+            If Tortenix.Core.ViewModels.Bootstrapper.CheckIfApplicationIsInDesignMode Then Return False
             Return ServiceType_ServiceTypeLK?.IncludeTimeInOfferEmails
         End Get
     End Property

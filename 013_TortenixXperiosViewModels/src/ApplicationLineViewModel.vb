@@ -173,7 +173,7 @@ Partial Public Class ApplicationLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.PropertyDefault
                     ' Under the default rule, View mode hides a zero amount, while every other
                     ' view mode always shows the field so it can be edited.
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
                         ' This reads AccompanistCost, so in View mode a line with no model (which
                         ' reads as 0) is hidden as well.
                         If AccompanistCost = 0 Then
@@ -359,7 +359,7 @@ Partial Public Class ApplicationLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.PropertyVisible
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.PropertyDefault
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
                         ' In View mode a zero VAT amount is hidden, and this includes a line with
                         ' no model, which reads as 0.
                         If AccompanistVATValue = 0 Then
@@ -444,7 +444,7 @@ Partial Public Class ApplicationLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.PropertyVisible
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.PropertyDefault
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
                         ' In Visual Basic, Nothing = "" is True, so both an empty code and one
                         ' that was never set are hidden in View mode.
                         If ActivityCode = "" Then
@@ -529,7 +529,7 @@ Partial Public Class ApplicationLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.PropertyVisible
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.PropertyDefault
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
                         ' Both Nothing and "" compare equal to "" here, so either one hides the
                         ' description in View mode.
                         If ActivityDsc = "" Then
@@ -646,7 +646,7 @@ Partial Public Class ApplicationLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.PropertyVisible
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.PropertyDefault
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
                         If ActivityID Is Nothing Then
                             Return False
                         Else
@@ -774,7 +774,7 @@ Partial Public Class ApplicationLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.PropertyVisible
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.PropertyDefault
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
                         ' In View mode a line with no rate hides the field under the default rule.
                         ' In other modes the field stays visible so a rate can be chosen.
                         If ActivityRate Is Nothing Then
@@ -902,7 +902,7 @@ Partial Public Class ApplicationLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.PropertyVisible
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.PropertyDefault
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
                         ' In View mode, a line with no additional-information form hides this
                         ' field under the default rule.
                         If AdditionalInformationForm Is Nothing Then

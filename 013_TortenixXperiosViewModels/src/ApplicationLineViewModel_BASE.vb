@@ -59,7 +59,7 @@ Partial Public Class ApplicationLineViewModel
 		Get
 #Disable Warning BC42105 ' Function doesn't return a value on all code paths
 			' In design mode a fixed text is returned, so no ItemModel is needed.
-			If Core.ViewModels.Bootstrapper.IsDesignMode = True Then
+			If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode = True Then
 				Return "(DietaryNeeds Value)"
 			Else
 				' With no ItemModel the getter falls through and returns Nothing, the default
@@ -155,7 +155,7 @@ Partial Public Class ApplicationLineViewModel
 	<VSEditor("tblApplicationLine", "Disability1")>
 	Public Property Disability1 As Nullable(Of Guid)
 		Get
-			If Core.ViewModels.Bootstrapper.IsDesignMode = True Then
+			If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode = True Then
 				' In design mode a fixed Guid is returned. Disability1_IsChecked therefore
 				' reads True, and the View-mode rule shows the field.
 				Return Guid.Parse("00000000-0000-0000-0000-000000000000")
@@ -278,7 +278,7 @@ Partial Public Class ApplicationLineViewModel
 	<VSEditor("tblApplicationLine", "Disability2")>
 	Public Property Disability2 As Nullable(Of Guid)
 		Get
-			If Core.ViewModels.Bootstrapper.IsDesignMode = True Then
+			If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode = True Then
 				' A fixed Guid in design mode makes Disability2_IsChecked read True.
 				Return Guid.Parse("00000000-0000-0000-0000-000000000000")
 			Else
@@ -390,7 +390,7 @@ Partial Public Class ApplicationLineViewModel
 	<VSEditor("tblApplicationLine", "Disability3")>
 	Public Property Disability3 As Nullable(Of Guid)
 		Get
-			If Core.ViewModels.Bootstrapper.IsDesignMode = True Then
+			If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode = True Then
 				' A fixed Guid in design mode makes Disability3_IsChecked read True.
 				Return Guid.Parse("00000000-0000-0000-0000-000000000000")
 			Else
@@ -502,7 +502,7 @@ Partial Public Class ApplicationLineViewModel
 	<VSEditor("tblApplicationLine", "Disability4")>
 	Public Property Disability4 As Nullable(Of Guid)
 		Get
-			If Core.ViewModels.Bootstrapper.IsDesignMode = True Then
+			If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode = True Then
 				' A fixed Guid in design mode makes Disability4_IsChecked read True.
 				Return Guid.Parse("00000000-0000-0000-0000-000000000000")
 			Else
@@ -614,7 +614,7 @@ Partial Public Class ApplicationLineViewModel
 	<VSEditor("tblApplicationLine", "Disability5")>
 	Public Property Disability5 As Nullable(Of Guid)
 		Get
-			If Core.ViewModels.Bootstrapper.IsDesignMode = True Then
+			If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode = True Then
 				' A fixed Guid in design mode makes Disability5_IsChecked read True.
 				Return Guid.Parse("00000000-0000-0000-0000-000000000000")
 			Else
@@ -726,7 +726,7 @@ Partial Public Class ApplicationLineViewModel
 	<VSEditor("tblApplicationLine", "Disability6")>
 	Public Property Disability6 As Nullable(Of Guid)
 		Get
-			If Core.ViewModels.Bootstrapper.IsDesignMode = True Then
+			If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode = True Then
 				' A fixed Guid in design mode makes Disability6_IsChecked read True.
 				Return Guid.Parse("00000000-0000-0000-0000-000000000000")
 			Else
@@ -838,7 +838,7 @@ Partial Public Class ApplicationLineViewModel
 	<VSEditor("tblApplicationLine", "Disability7")>
 	Public Property Disability7 As Nullable(Of Guid)
 		Get
-			If Core.ViewModels.Bootstrapper.IsDesignMode = True Then
+			If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode = True Then
 				' A fixed Guid in design mode makes Disability7_IsChecked read True.
 				Return Guid.Parse("00000000-0000-0000-0000-000000000000")
 			Else

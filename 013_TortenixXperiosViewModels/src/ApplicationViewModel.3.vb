@@ -207,7 +207,7 @@ Partial Public Class ApplicationViewModel
                     Select Case Me.ViewMode
                         ' In Details mode a TransNo of 0 hides the field. In every other view
                         ' mode the field is shown.
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Details
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Details
                             ' In Details view mode, the value should display empty fields
                             Select Case Me.InvoiceTransID_TransNo
                                 ' If the value is Zero, The value should not display
@@ -306,7 +306,7 @@ Partial Public Class ApplicationViewModel
                     Select Case Me.ViewMode
                         ' In Details mode a TransDate equal to Date.MinValue (1 January 0001)
                         ' hides the field. In other view modes it is always shown.
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Details
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Details
                             ' In Details view mode, the value should display empty fields
                             Select Case Me.InvoiceTransID_TransDate
                                 ' If the value is the minimum date, The value should not display
@@ -466,7 +466,7 @@ Partial Public Class ApplicationViewModel
                     Select Case Me.ViewMode
                         ' In Details mode a TransValue of 0 hides the field, so a zero-value
                         ' invoice shows no amount there.
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Details
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Details
                             ' In Details view mode, the value should display empty fields
                             Select Case Me.InvoiceTransID_TransValue
                                 ' If the value is Zero, The value should not display
@@ -556,7 +556,7 @@ Partial Public Class ApplicationViewModel
                     Select Case Me.ViewMode
                         ' In Details mode a PaidValue of 0 hides the field. Other view modes
                         ' show it, as "£0.00" under en-GB.
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Details
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Details
                             ' In Details view mode, the value should display empty fields
                             Select Case Me.InvoiceTransID_PaidValue
                                 ' If the value is Zero, The value should not display
@@ -663,7 +663,7 @@ Partial Public Class ApplicationViewModel
                         ' Select Case on a string uses Visual Basic string comparison, where
                         ' Nothing equals "". A status that has not loaded yet therefore also
                         ' hides the field in Details mode.
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Details
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Details
                             ' In Details view mode, the value should display empty fields
                             Select Case Me.InvoiceTransID_Status
                                 ' If the value is empty, The value should not display
@@ -821,7 +821,7 @@ Partial Public Class ApplicationViewModel
                     Select Case Me.ViewMode
                         ' As with Status, Nothing matches "" here, so an OrderNo that is not
                         ' loaded yet hides the field in Details mode.
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Details
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Details
                             ' In Details view mode, the value should display empty fields
                             Select Case Me.InvoiceTransID_OrderNo
                                 ' If the value is empty, The value should not display
@@ -895,7 +895,7 @@ Partial Public Class ApplicationViewModel
                     Select Case Me.ViewMode
                         ' Nothing matches "" in this string Select, so a missing or not yet
                         ' loaded InvoiceHeading hides the field in Details mode.
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Details
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Details
                             ' In Details view mode, the value should display empty fields
                             Select Case Me.InvoiceTransID_InvoiceHeading
                                 ' If the value is empty, The value should not display
@@ -1038,7 +1038,7 @@ Partial Public Class ApplicationViewModel
                         ' AcademicYearTerm is the only nullable value in this group. When
                         ' there is no term, including while the lookup is still loading, the
                         ' field is hidden in Details mode.
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Details
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Details
                             ' In Details view mode, the value should display empty fields
                             Select Case Me.InvoiceTransID_AcademicYearTerm.HasValue
                                 ' If there is no value, The value should not display

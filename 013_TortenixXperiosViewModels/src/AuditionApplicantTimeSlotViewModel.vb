@@ -415,7 +415,7 @@ Partial Public Class AuditionApplicantTimeSlotViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
                     Select Case ViewMode
-                        Case Tortenix.Xperios.ViewModels.BaseViewModel.LookupViewModeEnum.List
+                        Case Tortenix.Core.ViewModels.BaseViewModel.LookupViewModeEnum.List
 
                             ' In list mode, a slot time equal to Date.MinValue (lookup not loaded
                             ' or no value) hides the column. Every other mode shows it.
@@ -542,7 +542,7 @@ Partial Public Class AuditionApplicantTimeSlotViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
                     Select Case ViewMode
-                        Case Tortenix.Xperios.ViewModels.BaseViewModel.LookupViewModeEnum.List
+                        Case Tortenix.Core.ViewModels.BaseViewModel.LookupViewModeEnum.List
 
                             ' In list mode, a zero duration hides the column. A slot lookup that
                             ' has not been loaded also gives zero here.

@@ -54,7 +54,7 @@ Partial Public Class AuditionApplicantViewModel
         Get
             ' In design mode a fixed sample is returned and Debtor_DebtorLK is never read, so no
             ' background load is started from the designer.
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
                 Return "(DisplayName)"
             Else
                 Return Debtor_DebtorLK?.DisplayName

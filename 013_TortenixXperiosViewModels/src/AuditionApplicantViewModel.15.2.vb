@@ -100,7 +100,7 @@ Partial Public Class AuditionApplicantViewModel
     Get
       ' The designer gets a fixed placeholder and never touches the lookup or the parent
       ' collection.
-      If Core.ViewModels.Bootstrapper.IsDesignMode Then Return "(DisplayName)"
+      If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return "(DisplayName)"
       Return DiscountCodeID_DiscountCodeLK?.DisplayName
     End Get
   End Property

@@ -20,14 +20,14 @@ Partial Public Class AuditionApplicantViewModel
     Public ReadOnly Property Subsidy_SubsidyFullDsc_Visible As Boolean
         Get
             Select Case MyBase.UserCodeCheckVisibility("Subsidy_SubsidyFullDsc")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Auto
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Auto
                     Select Case Me.ViewMode
                         ' In VB a Nothing string equals "", so in view mode None the field is
                         ' hidden both when the subsidy is missing and when its description is
                         ' blank. Every other view mode shows it.
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.None : If Subsidy_SubsidyFullDsc = "" Then Return False Else Return True
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.None : If Subsidy_SubsidyFullDsc = "" Then Return False Else Return True
                         Case Else : Return True
                     End Select
                 ' Any visibility result other than Hide, Show or Auto hides the field.
@@ -53,9 +53,9 @@ Partial Public Class AuditionApplicantViewModel
     Public ReadOnly Property Subsidy_SchoolID_Visible As Boolean
         Get
             Select Case MyBase.UserCodeCheckVisibility("Subsidy_SchoolID")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Auto
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Auto
                     Select Case Me.ViewMode
                         ' Auto has no emptiness test here, so the field shows in every view mode.
                         ' A missing subsidy is still shown as the empty Guid.
@@ -106,11 +106,11 @@ Partial Public Class AuditionApplicantViewModel
     Public ReadOnly Property Subsidy_SubsidyType_Visible As Boolean
         Get
             Select Case MyBase.UserCodeCheckVisibility("Subsidy_SubsidyType")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Auto
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Auto
                     Select Case Me.ViewMode
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.None : If Subsidy_SubsidyType = "" Then Return False Else Return True
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.None : If Subsidy_SubsidyType = "" Then Return False Else Return True
                         Case Else : Return True
                     End Select
                 Case Else : Return False
@@ -124,9 +124,9 @@ Partial Public Class AuditionApplicantViewModel
     Public ReadOnly Property Subsidy_SubsidyType_PercentageSubsidy_Visible As Boolean
         Get
             Select Case MyBase.UserCodeCheckVisibility("Subsidy_SubsidyType_PercentageSubsidy")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Auto : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Auto : Return True
                 Case Else : Return False
             End Select
         End Get
@@ -137,9 +137,9 @@ Partial Public Class AuditionApplicantViewModel
     Public ReadOnly Property Subsidy_SubsidyType_ValueSubsidy_Visible As Boolean
         Get
             Select Case MyBase.UserCodeCheckVisibility("Subsidy_SubsidyType_ValueSubsidy")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Auto : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Auto : Return True
                 Case Else : Return False
             End Select
         End Get
@@ -169,14 +169,14 @@ Partial Public Class AuditionApplicantViewModel
     Public ReadOnly Property Subsidy_SubsidyValue_Visible As Boolean
         Get
             Select Case MyBase.UserCodeCheckVisibility("Subsidy_SubsidyValue")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Auto
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Auto
                     Select Case Me.ViewMode
                         ' Comparing a Single with Nothing tests for 0. In view mode None, a 0
                         ' subsidy value is hidden exactly like a missing subsidy, since both read
                         ' as 0.0.
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.None : If Subsidy_SubsidyValue = Nothing Then Return False Else Return True
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.None : If Subsidy_SubsidyValue = Nothing Then Return False Else Return True
                         Case Else : Return True
                     End Select
                 Case Else : Return False
@@ -199,9 +199,9 @@ Partial Public Class AuditionApplicantViewModel
     Public ReadOnly Property Subsidy_SubsidyCoversOutOfSchoolActivity_Visible As Boolean
         Get
             Select Case MyBase.UserCodeCheckVisibility("Subsidy_SubsidyCoversOutOfSchoolActivity")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Auto
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Auto
                     Select Case Me.ViewMode
                         ' A Boolean has no empty state, so False is shown just like True.
                         Case Else : Return True
@@ -226,9 +226,9 @@ Partial Public Class AuditionApplicantViewModel
     Public ReadOnly Property Subsidy_SubsidyCoversTuition_Visible As Boolean
         Get
             Select Case MyBase.UserCodeCheckVisibility("Subsidy_SubsidyCoversTuition")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Auto
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Auto
                     Select Case Me.ViewMode
                         Case Else : Return True
                     End Select
@@ -252,9 +252,9 @@ Partial Public Class AuditionApplicantViewModel
     Public ReadOnly Property Subsidy_SubsidyCoversHire_Visible As Boolean
         Get
             Select Case MyBase.UserCodeCheckVisibility("Subsidy_SubsidyCoversHire")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Auto
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Auto
                     Select Case Me.ViewMode
                         Case Else : Return True
                     End Select

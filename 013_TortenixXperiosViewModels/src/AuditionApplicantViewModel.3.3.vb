@@ -45,10 +45,10 @@ Partial Public Class AuditionApplicantViewModel
 			' Hidden and Visible from UserCodeCheckVisibility are final. Always hides an empty
 			' field only in View mode and shows it in every other mode. Any other result hides it.
 			Select Case UserCodeCheckVisibility("Debtor")
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden : Return False
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible : Return True
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Always
-					If Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+				Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden : Return False
+				Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible : Return True
+				Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Always
+					If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
 						If Debtor.HasValue = False Then Return False Else Return True
 					Else
 						Return True
@@ -125,10 +125,10 @@ Partial Public Class AuditionApplicantViewModel
 	Public Overrides ReadOnly Property Discount_Visible As Boolean
 		Get
 			Select Case UserCodeCheckVisibility("Discount")
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden : Return False
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible : Return True
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Always
-					If Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+				Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden : Return False
+				Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible : Return True
+				Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Always
+					If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
 						' A zero discount counts as empty, so it is hidden when only viewing.
 						If Discount = 0 Then Return False Else Return True
 					Else
@@ -198,10 +198,10 @@ Partial Public Class AuditionApplicantViewModel
 	Public Overrides ReadOnly Property DiscountCodeAmt_Visible As Boolean
 		Get
 			Select Case UserCodeCheckVisibility("DiscountCodeAmt")
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden : Return False
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible : Return True
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Always
-					If Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+				Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden : Return False
+				Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible : Return True
+				Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Always
+					If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
 						If DiscountCodeAmt = 0 Then Return False Else Return True
 					Else
 						Return True
@@ -296,10 +296,10 @@ Partial Public Class AuditionApplicantViewModel
 	Public Overrides ReadOnly Property DiscountCodeID_Visible As Boolean
 		Get
 			Select Case UserCodeCheckVisibility("DiscountCodeID")
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden : Return False
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible : Return True
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Always
-					If Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+				Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden : Return False
+				Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible : Return True
+				Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Always
+					If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
 						If DiscountCodeID.HasValue = False Then Return False Else Return True
 					Else
 						Return True
@@ -362,10 +362,10 @@ Partial Public Class AuditionApplicantViewModel
 	Public Overrides ReadOnly Property DiscountDsc_Visible As Boolean
 		Get
 			Select Case UserCodeCheckVisibility("DiscountDsc")
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden : Return False
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible : Return True
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Always
-					If Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+				Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden : Return False
+				Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible : Return True
+				Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Always
+					If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
 						' In Visual Basic, comparing a Nothing string with "" gives True, so a
 						' description that is Nothing is also hidden here.
 						If DiscountDsc = "" Then Return False Else Return True
@@ -429,10 +429,10 @@ Partial Public Class AuditionApplicantViewModel
 	Public Overrides ReadOnly Property Experience_Visible As Boolean
 		Get
 			Select Case UserCodeCheckVisibility("Experience")
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden : Return False
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible : Return True
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Always
-					If Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+				Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden : Return False
+				Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible : Return True
+				Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Always
+					If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
 						If Experience = "" Then Return False Else Return True
 					Else
 						Return True
@@ -500,10 +500,10 @@ Partial Public Class AuditionApplicantViewModel
 	Public Overrides ReadOnly Property Fee_Visible As Boolean
 		Get
 			Select Case UserCodeCheckVisibility("Fee")
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden : Return False
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible : Return True
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Always
-					If Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+				Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden : Return False
+				Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible : Return True
+				Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Always
+					If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
 						' A zero fee counts as empty and is hidden in View mode, the same as a
 						' missing value.
 						If Fee = 0 Then Return False Else Return True
@@ -603,10 +603,10 @@ Partial Public Class AuditionApplicantViewModel
 	Public Overrides ReadOnly Property FinishDate_Visible As Boolean
 		Get
 			Select Case UserCodeCheckVisibility("FinishDate")
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden : Return False
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible : Return True
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Always
-					If Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+				Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden : Return False
+				Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible : Return True
+				Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Always
+					If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
 						If FinishDate.HasValue = False Then Return False Else Return True
 					Else
 						Return True

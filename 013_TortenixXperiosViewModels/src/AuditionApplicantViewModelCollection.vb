@@ -29,7 +29,7 @@ Partial Public Class AuditionApplicantViewModelCollection
 			Dim _strResult As String = ""
 
 			If (Not Me.UserGetLabelDsc("AdditionalInformationForm", _strResult)) Then
-				_strResult = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("AdditionalInformationForm", "Additional Information Form")
+				_strResult = XperiosLanguage.GetLanguageString("AdditionalInformationForm", "Additional Information Form")
 			End If
 
 			Return _strResult
@@ -40,7 +40,7 @@ Partial Public Class AuditionApplicantViewModelCollection
 			Dim _strResult As String = ""
 
 			If (Not Me.UserGetLabelDsc("AdditionalInformationXML", _strResult)) Then
-				_strResult = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("AdditionalInformationXML", "Additional Information XML")
+				_strResult = XperiosLanguage.GetLanguageString("AdditionalInformationXML", "Additional Information XML")
 			End If
 
 			Return _strResult
@@ -51,7 +51,7 @@ Partial Public Class AuditionApplicantViewModelCollection
 			Dim _strResult As String = ""
 
 			If (Not Me.UserGetLabelDsc("ApplicationDateTime", _strResult)) Then
-				_strResult = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ApplicationDateTime", "Application Date Time")
+				_strResult = XperiosLanguage.GetLanguageString("ApplicationDateTime", "Application Date Time")
 			End If
 
 			Return _strResult
@@ -62,7 +62,7 @@ Partial Public Class AuditionApplicantViewModelCollection
 			Dim _strResult As String = ""
 
 			If (Not Me.UserGetLabelDsc("ApplicationRef", _strResult)) Then
-				_strResult = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ApplicationRef", "Application Ref")
+				_strResult = XperiosLanguage.GetLanguageString("ApplicationRef", "Application Ref")
 			End If
 
 			Return _strResult
@@ -73,7 +73,7 @@ Partial Public Class AuditionApplicantViewModelCollection
 			Dim _strResult As String = ""
 
 			If (Not Me.UserGetLabelDsc("Audition", _strResult)) Then
-				_strResult = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("Audition", "Audition")
+				_strResult = XperiosLanguage.GetLanguageString("Audition", "Audition")
 			End If
 
 			Return _strResult
@@ -84,7 +84,7 @@ Partial Public Class AuditionApplicantViewModelCollection
 			Dim _strResult As String = ""
 
 			If (Not Me.UserGetLabelDsc("AuditionApplicant", _strResult)) Then
-				_strResult = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("AuditionApplicant", "Audition Applicant")
+				_strResult = XperiosLanguage.GetLanguageString("AuditionApplicant", "Audition Applicant")
 			End If
 
 			Return _strResult
@@ -95,7 +95,7 @@ Partial Public Class AuditionApplicantViewModelCollection
 			Dim _strResult As String = ""
 
 			If (Not Me.UserGetLabelDsc("AuditionResultXML", _strResult)) Then
-				_strResult = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("AuditionResultXML", "Audition Result XML")
+				_strResult = XperiosLanguage.GetLanguageString("AuditionResultXML", "Audition Result XML")
 			End If
 
 			Return _strResult
@@ -106,7 +106,7 @@ Partial Public Class AuditionApplicantViewModelCollection
 			Dim _strResult As String = ""
 
 			If (Not Me.UserGetLabelDsc("Booker", _strResult)) Then
-				_strResult = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("Booker", "Booker")
+				_strResult = XperiosLanguage.GetLanguageString("Booker", "Booker")
 			End If
 
 			Return _strResult
@@ -117,7 +117,7 @@ Partial Public Class AuditionApplicantViewModelCollection
 			Dim _strResult As String = ""
 
 			If (Not Me.UserGetLabelDsc("Bursary1", _strResult)) Then
-				_strResult = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("Bursary1", "Bursary 1")
+				_strResult = XperiosLanguage.GetLanguageString("Bursary1", "Bursary 1")
 			End If
 
 			Return _strResult
@@ -128,7 +128,7 @@ Partial Public Class AuditionApplicantViewModelCollection
 			Dim _strResult As String = ""
 
 			If (Not Me.UserGetLabelDsc("Bursary1Amt", _strResult)) Then
-				_strResult = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("Bursary1Amt", "Bursary 1 Amt")
+				_strResult = XperiosLanguage.GetLanguageString("Bursary1Amt", "Bursary 1 Amt")
 			End If
 
 			Return _strResult
@@ -139,7 +139,7 @@ Partial Public Class AuditionApplicantViewModelCollection
 			Dim _strResult As String = ""
 
 			If (Not Me.UserGetLabelDsc("Bursary2", _strResult)) Then
-				_strResult = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("Bursary2", "Bursary 2")
+				_strResult = XperiosLanguage.GetLanguageString("Bursary2", "Bursary 2")
 			End If
 
 			Return _strResult
@@ -150,7 +150,7 @@ Partial Public Class AuditionApplicantViewModelCollection
 			Dim _strResult As String = ""
 
 			If (Not Me.UserGetLabelDsc("Bursary2Amt", _strResult)) Then
-				_strResult = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("Bursary2Amt", "Bursary 2 Amt")
+				_strResult = XperiosLanguage.GetLanguageString("Bursary2Amt", "Bursary 2 Amt")
 			End If
 
 			Return _strResult
@@ -161,7 +161,7 @@ Partial Public Class AuditionApplicantViewModelCollection
 			Dim _strResult As String = ""
 
 			If (Not Me.UserGetLabelDsc("ChangeRequestDate", _strResult)) Then
-				_strResult = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ChangeRequestDate", "Change Request Date")
+				_strResult = XperiosLanguage.GetLanguageString("ChangeRequestDate", "Change Request Date")
 			End If
 
 			Return _strResult
@@ -172,7 +172,7 @@ Partial Public Class AuditionApplicantViewModelCollection
 			Dim _strResult As String = ""
 
 			If (Not Me.UserGetLabelDsc("ChangeRequestInfo", _strResult)) Then
-				_strResult = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ChangeRequestInfo", "Change Request Info")
+				_strResult = XperiosLanguage.GetLanguageString("ChangeRequestInfo", "Change Request Info")
 			End If
 
 			Return _strResult
@@ -183,7 +183,7 @@ Partial Public Class AuditionApplicantViewModelCollection
 			Dim _strResult As String = ""
 
 			If (Not Me.UserGetLabelDsc("Debtor", _strResult)) Then
-				_strResult = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("Debtor", "Debtor")
+				_strResult = XperiosLanguage.GetLanguageString("Debtor", "Debtor")
 			End If
 
 			Return _strResult
@@ -194,7 +194,7 @@ Partial Public Class AuditionApplicantViewModelCollection
 			Dim _strResult As String = ""
 
 			If (Not Me.UserGetLabelDsc("Discount", _strResult)) Then
-				_strResult = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("Discount", "Discount")
+				_strResult = XperiosLanguage.GetLanguageString("Discount", "Discount")
 			End If
 
 			Return _strResult
@@ -205,7 +205,7 @@ Partial Public Class AuditionApplicantViewModelCollection
 			Dim _strResult As String = ""
 
 			If (Not Me.UserGetLabelDsc("DiscountCodeID", _strResult)) Then
-				_strResult = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("DiscountCodeID", "Discount Code ID")
+				_strResult = XperiosLanguage.GetLanguageString("DiscountCodeID", "Discount Code ID")
 			End If
 
 			Return _strResult
@@ -218,7 +218,7 @@ Partial Public Class AuditionApplicantViewModelCollection
 			If (Not Me.UserGetLabelDsc("DiscountDsc", _strResult)) Then
 				' This default text matches Discount_ColLabel. Unless a user label is set,
 				' both columns show "Discount".
-				_strResult = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("DiscountDsc", "Discount")
+				_strResult = XperiosLanguage.GetLanguageString("DiscountDsc", "Discount")
 			End If
 
 			Return _strResult
@@ -229,7 +229,7 @@ Partial Public Class AuditionApplicantViewModelCollection
 			Dim _strResult As String = ""
 
 			If (Not Me.UserGetLabelDsc("Experience", _strResult)) Then
-				_strResult = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("Experience", "Experience")
+				_strResult = XperiosLanguage.GetLanguageString("Experience", "Experience")
 			End If
 
 			Return _strResult
@@ -240,7 +240,7 @@ Partial Public Class AuditionApplicantViewModelCollection
 			Dim _strResult As String = ""
 
 			If (Not Me.UserGetLabelDsc("FinishDate", _strResult)) Then
-				_strResult = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("FinishDate", "Finish Date")
+				_strResult = XperiosLanguage.GetLanguageString("FinishDate", "Finish Date")
 			End If
 
 			Return _strResult
@@ -251,7 +251,7 @@ Partial Public Class AuditionApplicantViewModelCollection
 			Dim _strResult As String = ""
 
 			If (Not Me.UserGetLabelDsc("InterestSource", _strResult)) Then
-				_strResult = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("InterestSource", "Interest Source")
+				_strResult = XperiosLanguage.GetLanguageString("InterestSource", "Interest Source")
 			End If
 
 			Return _strResult
@@ -262,7 +262,7 @@ Partial Public Class AuditionApplicantViewModelCollection
 			Dim _strResult As String = ""
 
 			If (Not Me.UserGetLabelDsc("InvoiceTransID", _strResult)) Then
-				_strResult = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("InvoiceTransID", "Invoice Trans ID")
+				_strResult = XperiosLanguage.GetLanguageString("InvoiceTransID", "Invoice Trans ID")
 			End If
 
 			Return _strResult
@@ -273,7 +273,7 @@ Partial Public Class AuditionApplicantViewModelCollection
 			Dim _strResult As String = ""
 
 			If (Not Me.UserGetLabelDsc("LeaveReason", _strResult)) Then
-				_strResult = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("LeaveReason", "Leave Reason")
+				_strResult = XperiosLanguage.GetLanguageString("LeaveReason", "Leave Reason")
 			End If
 
 			Return _strResult
@@ -284,7 +284,7 @@ Partial Public Class AuditionApplicantViewModelCollection
 			Dim _strResult As String = ""
 
 			If (Not Me.UserGetLabelDsc("LeaveReasonInfo", _strResult)) Then
-				_strResult = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("LeaveReasonInfo", "Leave Reason Info")
+				_strResult = XperiosLanguage.GetLanguageString("LeaveReasonInfo", "Leave Reason Info")
 			End If
 
 			Return _strResult
@@ -295,7 +295,7 @@ Partial Public Class AuditionApplicantViewModelCollection
 			Dim _strResult As String = ""
 
 			If (Not Me.UserGetLabelDsc("LeaveRequestDate", _strResult)) Then
-				_strResult = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("LeaveRequestDate", "Leave Request Date")
+				_strResult = XperiosLanguage.GetLanguageString("LeaveRequestDate", "Leave Request Date")
 			End If
 
 			Return _strResult
@@ -306,7 +306,7 @@ Partial Public Class AuditionApplicantViewModelCollection
 			Dim _strResult As String = ""
 
 			If (Not Me.UserGetLabelDsc("LeaveRequestInfo", _strResult)) Then
-				_strResult = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("LeaveRequestInfo", "Leave Request Info")
+				_strResult = XperiosLanguage.GetLanguageString("LeaveRequestInfo", "Leave Request Info")
 			End If
 
 			Return _strResult
@@ -317,7 +317,7 @@ Partial Public Class AuditionApplicantViewModelCollection
 			Dim _strResult As String = ""
 
 			If (Not Me.UserGetLabelDsc("Narrative", _strResult)) Then
-				_strResult = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("Narrative", "Narrative")
+				_strResult = XperiosLanguage.GetLanguageString("Narrative", "Narrative")
 			End If
 
 			Return _strResult
@@ -328,7 +328,7 @@ Partial Public Class AuditionApplicantViewModelCollection
 			Dim _strResult As String = ""
 
 			If (Not Me.UserGetLabelDsc("PupilID", _strResult)) Then
-				_strResult = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("PupilID", "Pupil ID")
+				_strResult = XperiosLanguage.GetLanguageString("PupilID", "Pupil ID")
 			End If
 
 			Return _strResult
@@ -339,7 +339,7 @@ Partial Public Class AuditionApplicantViewModelCollection
 			Dim _strResult As String = ""
 
 			If (Not Me.UserGetLabelDsc("Reason", _strResult)) Then
-				_strResult = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("Reason", "Reason")
+				_strResult = XperiosLanguage.GetLanguageString("Reason", "Reason")
 			End If
 
 			Return _strResult
@@ -350,7 +350,7 @@ Partial Public Class AuditionApplicantViewModelCollection
 			Dim _strResult As String = ""
 
 			If (Not Me.UserGetLabelDsc("Subsidy", _strResult)) Then
-				_strResult = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("Subsidy", "Subsidy")
+				_strResult = XperiosLanguage.GetLanguageString("Subsidy", "Subsidy")
 			End If
 
 			Return _strResult
@@ -361,7 +361,7 @@ Partial Public Class AuditionApplicantViewModelCollection
 			Dim _strResult As String = ""
 
 			If (Not Me.UserGetLabelDsc("Tags", _strResult)) Then
-				_strResult = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("Tags", "Tags")
+				_strResult = XperiosLanguage.GetLanguageString("Tags", "Tags")
 			End If
 
 			Return _strResult
@@ -372,7 +372,7 @@ Partial Public Class AuditionApplicantViewModelCollection
 			Dim _strResult As String = ""
 
 			If (Not Me.UserGetLabelDsc("VATCode", _strResult)) Then
-				_strResult = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("VATCode", "VATCode")
+				_strResult = XperiosLanguage.GetLanguageString("VATCode", "VATCode")
 			End If
 
 			Return _strResult

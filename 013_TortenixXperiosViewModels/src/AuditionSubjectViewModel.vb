@@ -25,7 +25,7 @@ Partial Public Class AuditionSubjectViewModel
     Public Property Audition As System.Guid
         Get
             ' Design mode returns Guid.Empty so the designer can render without a model.
-            If Core.Bootstrapper.IsDesignMode Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
+            If Bootstrapper.IsDesignMode Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
             ' The loaded model wins. Without one, the value comes from the lookup view model. If
             ' neither exists, Nothing yields Guid.Empty.
             If Me.ItemModel IsNot Nothing Then
@@ -117,7 +117,7 @@ Partial Public Class AuditionSubjectViewModel
 	<VSEditor("tblAuditionSubject", "AuditionSubject")>
     Public Property AuditionSubject As System.Guid
         Get
-            If Core.Bootstrapper.IsDesignMode Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
+            If Bootstrapper.IsDesignMode Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
             If Me.ItemModel IsNot Nothing Then
                 Return Me.ItemModel.AuditionSubject
             End If
@@ -194,7 +194,7 @@ Partial Public Class AuditionSubjectViewModel
 	<VSEditor("tblAuditionSubject", "Subject")>
     Public Property Subject As System.Guid
         Get
-            If Core.Bootstrapper.IsDesignMode Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
+            If Bootstrapper.IsDesignMode Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
             If Me.ItemModel IsNot Nothing Then
                 Return Me.ItemModel.Subject
             End If
@@ -352,7 +352,7 @@ Partial Public Class AuditionSubjectViewModel
     <VSEditor("tblSubject", "SubjectDsc", MaxLength:=30)>
     Public ReadOnly Property Subject_SubjectDsc As String
         Get
-            If Core.Bootstrapper.IsDesignMode Then Return "(SubjectDsc Value)"
+            If Bootstrapper.IsDesignMode Then Return "(SubjectDsc Value)"
             ' This is Nothing when no subject lookup entry is selected.
             Return Me.Subject_SubjectLK?.SubjectDsc
         End Get
@@ -395,7 +395,7 @@ Partial Public Class AuditionSubjectViewModel
     <VSEditor("tblSubject", "ResourceGroup")>
     Public ReadOnly Property Subject_ResourceGroup As System.Nullable(Of System.Guid)
         Get
-            If Core.Bootstrapper.IsDesignMode Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
+            If Bootstrapper.IsDesignMode Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
             Return Me.Subject_SubjectLK?.ResourceGroup
         End Get
     End Property

@@ -51,7 +51,7 @@ Partial Public Class AuditionViewModel
             ' At design time the lookup is never read. The getter returns a non-empty
             ' placeholder, so the field passes the view-mode-0 empty check and still appears
             ' in the designer.
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "(ReplyEmail Value)"
             Else
                 ' The ?. returns Nothing instead of throwing when no service type lookup is
@@ -101,7 +101,7 @@ Partial Public Class AuditionViewModel
     <VSEditor("tblServiceType", "EnquiryTelNo", MaxLength:=30)>
     Public ReadOnly Property ServiceType_EnquiryTelNo As String
         Get
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "(EnquiryTelNo Value)"
             Else
                 Return Me.ServiceType_ServiceTypeLK?.EnquiryTelNo
@@ -145,7 +145,7 @@ Partial Public Class AuditionViewModel
         Get
             ' The design-time value is False, so the designer shows the unticked state without
             ' touching the lookup.
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return False
             Else
                 ' If(...) collapses a missing lookup to False. "Not offering discount codes"
@@ -190,7 +190,7 @@ Partial Public Class AuditionViewModel
         Get
             ' Design time shows a sample count of 1 so the field has a non-zero value in the
             ' designer.
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
                 ' A missing lookup reads as 0 days. As a Byte the stored count is limited to 0
@@ -236,7 +236,7 @@ Partial Public Class AuditionViewModel
     <VSEditor("tblServiceType", "OfferOpenPeriodText", MaxLength:=4000)>
     Public ReadOnly Property ServiceType_OfferOpenPeriodText As String
         Get
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "(OfferOpenPeriodText Value)"
             Else
                 Return Me.ServiceType_ServiceTypeLK?.OfferOpenPeriodText
@@ -280,7 +280,7 @@ Partial Public Class AuditionViewModel
     <VSEditor("tblServiceType", "OfferNotificationFrequency")>
     Public ReadOnly Property ServiceType_OfferNotificationFrequency As Byte
         Get
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
                 ' Falls back to 0 when no service type is loaded, the same as the day counts.
@@ -322,7 +322,7 @@ Partial Public Class AuditionViewModel
     <VSEditor("tblServiceType", "DaysInvitesOpen")>
     Public ReadOnly Property ServiceType_DaysInvitesOpen As Byte
         Get
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
                 ' A missing lookup reads as 0 days open for invites.
@@ -363,7 +363,7 @@ Partial Public Class AuditionViewModel
     <VSEditor("tblServiceType", "InviteOpenPeriodText", MaxLength:=4000)>
     Public ReadOnly Property ServiceType_InviteOpenPeriodText As String
         Get
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "(InviteOpenPeriodText Value)"
             Else
                 Return Me.ServiceType_ServiceTypeLK?.InviteOpenPeriodText
@@ -407,7 +407,7 @@ Partial Public Class AuditionViewModel
     <VSEditor("tblServiceType", "InviteNotificationFrequency")>
     Public ReadOnly Property ServiceType_InviteNotificationFrequency As Byte
         Get
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
                 ' A missing lookup reads as a frequency of 0.
@@ -450,7 +450,7 @@ Partial Public Class AuditionViewModel
         Get
             ' The design-time value is non-null, so the manager field passes the null check
             ' and is visible in the designer.
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
                 Return Me.ServiceType_ServiceTypeLK?.Manager
@@ -494,7 +494,7 @@ Partial Public Class AuditionViewModel
     <VSEditor("tblServiceType", "AssistantManager")>
     Public ReadOnly Property ServiceType_AssistantManager As System.Guid?
         Get
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
                 Return Me.ServiceType_ServiceTypeLK?.AssistantManager
@@ -540,7 +540,7 @@ Partial Public Class AuditionViewModel
         Get
             ' Design time uses 0, which formats as "Individual". In view mode 0 it is hidden
             ' unless a user code says Show.
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return 0
             Else
                 ' A missing service type lookup yields 0, which the formatter below turns into
@@ -659,7 +659,7 @@ Partial Public Class AuditionViewModel
     <VSEditor("tblServiceType", "DelegateType1", MaxLength:=50)>
     Public ReadOnly Property ServiceType_DelegateType1 As String
         Get
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "(DelegateType1 Value)"
             Else
                 Return Me.ServiceType_ServiceTypeLK?.DelegateType1
@@ -704,7 +704,7 @@ Partial Public Class AuditionViewModel
     <VSEditor("tblServiceType", "DelegateType2", MaxLength:=50)>
     Public ReadOnly Property ServiceType_DelegateType2 As String
         Get
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "(DelegateType2 Value)"
             Else
                 Return Me.ServiceType_ServiceTypeLK?.DelegateType2
@@ -748,7 +748,7 @@ Partial Public Class AuditionViewModel
     <VSEditor("tblServiceType", "DelegateType3", MaxLength:=50)>
     Public ReadOnly Property ServiceType_DelegateType3 As String
         Get
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "(DelegateType3 Value)"
             Else
                 Return Me.ServiceType_ServiceTypeLK?.DelegateType3
@@ -792,7 +792,7 @@ Partial Public Class AuditionViewModel
     <VSEditor("tblServiceType", "DelegateType4", MaxLength:=50)>
     Public ReadOnly Property ServiceType_DelegateType4 As String
         Get
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "(DelegateType4 Value)"
             Else
                 Return Me.ServiceType_ServiceTypeLK?.DelegateType4
@@ -836,7 +836,7 @@ Partial Public Class AuditionViewModel
     <VSEditor("tblServiceType", "ShowInCatalog")>
     Public ReadOnly Property ServiceType_ShowInCatalog As Boolean
         Get
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return False
             Else
                 ' Falls back to False when no service type is loaded. The visibility rule for
@@ -878,7 +878,7 @@ Partial Public Class AuditionViewModel
     <VSEditor("tblServiceType", "NoteOfInterestArea")>
     Public ReadOnly Property ServiceType_NoteOfInterestArea As System.Guid?
         Get
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
                 Return Me.ServiceType_ServiceTypeLK?.NoteOfInterestArea
@@ -922,7 +922,7 @@ Partial Public Class AuditionViewModel
     <VSEditor("tblServiceType", "RequestAdditionalContactsIfAdult")>
     Public ReadOnly Property ServiceType_RequestAdditionalContactsIfAdult As Boolean
         Get
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return False
             Else
                 ' Falls back to False when no service type is loaded, so an absent lookup

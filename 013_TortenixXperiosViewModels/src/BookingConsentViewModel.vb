@@ -184,7 +184,7 @@ Case TortenixCoreEnums.CheckVisibilityEnum.Show
 	Return True
 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 	Select Case ViewMode
-		Case Tortenix.Xperios.Core.ViewModeType.Edit
+		Case TortenixCoreEnums.ViewModeType.Edit
 			' In Edit mode an empty BookingID is hidden. Every other mode shows it
 			' even when empty.
 			If BookingID Is Nothing Then Return False Else Return True
@@ -273,7 +273,7 @@ Case TortenixCoreEnums.CheckVisibilityEnum.Show
 	Return True
 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 	Select Case ViewMode
-		Case Tortenix.Xperios.Core.ViewModeType.Edit
+		Case TortenixCoreEnums.ViewModeType.Edit
 			' In Edit mode the pupil field shows only while a pupil is set.
 			If BookingPupil Is Nothing Then Return False Else Return True
 		Case Else
@@ -385,7 +385,7 @@ Case TortenixCoreEnums.CheckVisibilityEnum.Show
 	Return True
 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 	Select Case ViewMode
-		Case Tortenix.Xperios.Core.ViewModeType.Edit
+		Case TortenixCoreEnums.ViewModeType.Edit
 			' In Edit mode the date shows only while set, so unchecking
 			' ConsentDate1_IsChecked hides it.
 			If ConsentDate1 Is Nothing Then Return False Else Return True
@@ -487,7 +487,7 @@ Case TortenixCoreEnums.CheckVisibilityEnum.Show
 	Return True
 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 	Select Case ViewMode
-		Case Tortenix.Xperios.Core.ViewModeType.Edit
+		Case TortenixCoreEnums.ViewModeType.Edit
 			' An unset ConsentDate2 is hidden in Edit mode and shown in every
 			' other mode.
 			If ConsentDate2 Is Nothing Then Return False Else Return True
@@ -588,7 +588,7 @@ Case TortenixCoreEnums.CheckVisibilityEnum.Show
 	Return True
 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 	Select Case ViewMode
-		Case Tortenix.Xperios.Core.ViewModeType.Edit
+		Case TortenixCoreEnums.ViewModeType.Edit
 			If ConsentDate3 Is Nothing Then Return False Else Return True
 		Case Else
 			Return True
@@ -687,7 +687,7 @@ Case TortenixCoreEnums.CheckVisibilityEnum.Show
 	Return True
 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 	Select Case ViewMode
-		Case Tortenix.Xperios.Core.ViewModeType.Edit
+		Case TortenixCoreEnums.ViewModeType.Edit
 			If ConsentDate4 Is Nothing Then Return False Else Return True
 		Case Else
 			Return True
@@ -785,7 +785,7 @@ Case TortenixCoreEnums.CheckVisibilityEnum.Show
 	Return True
 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 	Select Case ViewMode
-		Case Tortenix.Xperios.Core.ViewModeType.Edit
+		Case TortenixCoreEnums.ViewModeType.Edit
 			If ConsentDate5 Is Nothing Then Return False Else Return True
 		Case Else
 			Return True
@@ -883,7 +883,7 @@ Case TortenixCoreEnums.CheckVisibilityEnum.Show
 	Return True
 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 	Select Case ViewMode
-		Case Tortenix.Xperios.Core.ViewModeType.Edit
+		Case TortenixCoreEnums.ViewModeType.Edit
 			If ConsentDate6 Is Nothing Then Return False Else Return True
 		Case Else
 			Return True
@@ -1598,7 +1598,7 @@ Case TortenixCoreEnums.CheckVisibilityEnum.Show
 	Return True
 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 	Select Case ViewMode
-		Case Tortenix.Xperios.Core.ViewModeType.Edit
+		Case TortenixCoreEnums.ViewModeType.Edit
 			' In Edit mode the field is hidden until a connection is linked.
 			If RequestConnectionID Is Nothing Then Return False Else Return True
 		Case Else
@@ -1706,7 +1706,7 @@ Case TortenixCoreEnums.CheckVisibilityEnum.Show
 	Return True
 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 	Select Case ViewMode
-		Case Tortenix.Xperios.Core.ViewModeType.Edit
+		Case TortenixCoreEnums.ViewModeType.Edit
 			' VB string equality treats Nothing as equal to "", so the status is
 			' hidden in Edit mode both when it is empty and when no connection is
 			' selected.
@@ -1748,7 +1748,7 @@ Case TortenixCoreEnums.CheckVisibilityEnum.Show
 	Return True
 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 	Select Case ViewMode
-		Case Tortenix.Xperios.Core.ViewModeType.Edit
+		Case TortenixCoreEnums.ViewModeType.Edit
 			' With no connection selected the Guid is Nothing, which hides the
 			' field in Edit mode.
 			If RequestConnectionID_PupilID Is Nothing Then Return False Else Return True
@@ -1787,7 +1787,7 @@ Case TortenixCoreEnums.CheckVisibilityEnum.Show
 	Return True
 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 	Select Case ViewMode
-		Case Tortenix.Xperios.Core.ViewModeType.Edit
+		Case TortenixCoreEnums.ViewModeType.Edit
 			If RequestConnectionID_ContactID Is Nothing Then Return False Else Return True
 		Case Else
 			Return True
@@ -1824,7 +1824,7 @@ Case TortenixCoreEnums.CheckVisibilityEnum.Show
 	Return True
 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 	Select Case ViewMode
-		Case Tortenix.Xperios.Core.ViewModeType.Edit
+		Case TortenixCoreEnums.ViewModeType.Edit
 			If RequestConnectionID_SchoolID Is Nothing Then Return False Else Return True
 		Case Else
 			Return True
@@ -1861,7 +1861,7 @@ Case TortenixCoreEnums.CheckVisibilityEnum.Show
 	Return True
 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 	Select Case ViewMode
-		Case Tortenix.Xperios.Core.ViewModeType.Edit
+		Case TortenixCoreEnums.ViewModeType.Edit
 			If RequestConnectionID_TeacherID Is Nothing Then Return False Else Return True
 		Case Else
 			Return True
@@ -1898,7 +1898,7 @@ Case TortenixCoreEnums.CheckVisibilityEnum.Show
 	Return True
 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 	Select Case ViewMode
-		Case Tortenix.Xperios.Core.ViewModeType.Edit
+		Case TortenixCoreEnums.ViewModeType.Edit
 			' The same VB rule applies: a missing connection gives Nothing, which
 			' equals "", and the field hides in Edit mode.
 			If RequestConnectionID_DietaryNeeds = "" Then Return False Else Return True
@@ -1937,7 +1937,7 @@ Case TortenixCoreEnums.CheckVisibilityEnum.Show
 	Return True
 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 	Select Case ViewMode
-		Case Tortenix.Xperios.Core.ViewModeType.Edit
+		Case TortenixCoreEnums.ViewModeType.Edit
 			If RequestConnectionID_SpecialAccess = "" Then Return False Else Return True
 		Case Else
 			Return True
@@ -1974,7 +1974,7 @@ Case TortenixCoreEnums.CheckVisibilityEnum.Show
 	Return True
 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 	Select Case ViewMode
-		Case Tortenix.Xperios.Core.ViewModeType.Edit
+		Case TortenixCoreEnums.ViewModeType.Edit
 			If RequestConnectionID_MedicalNotes = "" Then Return False Else Return True
 		Case Else
 			Return True
@@ -2011,7 +2011,7 @@ Case TortenixCoreEnums.CheckVisibilityEnum.Show
 	Return True
 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 	Select Case ViewMode
-		Case Tortenix.Xperios.Core.ViewModeType.Edit
+		Case TortenixCoreEnums.ViewModeType.Edit
 			If RequestConnectionID_FirstName = "" Then Return False Else Return True
 		Case Else
 			Return True
@@ -2048,7 +2048,7 @@ Case TortenixCoreEnums.CheckVisibilityEnum.Show
 	Return True
 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 	Select Case ViewMode
-		Case Tortenix.Xperios.Core.ViewModeType.Edit
+		Case TortenixCoreEnums.ViewModeType.Edit
 			If RequestConnectionID_LastName = "" Then Return False Else Return True
 		Case Else
 			Return True
@@ -2085,7 +2085,7 @@ Case TortenixCoreEnums.CheckVisibilityEnum.Show
 	Return True
 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 	Select Case ViewMode
-		Case Tortenix.Xperios.Core.ViewModeType.Edit
+		Case TortenixCoreEnums.ViewModeType.Edit
 			If RequestConnectionID_Email = "" Then Return False Else Return True
 		Case Else
 			Return True
@@ -2197,7 +2197,7 @@ Case TortenixCoreEnums.CheckVisibilityEnum.Show
 	Return True
 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 	Select Case ViewMode
-		Case Tortenix.Xperios.Core.ViewModeType.Edit
+		Case TortenixCoreEnums.ViewModeType.Edit
 			' Comparing an Integer with Nothing compares it with 0. A stored
 			' offset of 0 and a missing connection therefore both hide the field
 			' in Edit mode.
@@ -2237,7 +2237,7 @@ Case TortenixCoreEnums.CheckVisibilityEnum.Show
 	Return True
 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 	Select Case ViewMode
-		Case Tortenix.Xperios.Core.ViewModeType.Edit
+		Case TortenixCoreEnums.ViewModeType.Edit
 			If RequestConnectionID_BeenInCare = "" Then Return False Else Return True
 		Case Else
 			Return True
@@ -2274,7 +2274,7 @@ Case TortenixCoreEnums.CheckVisibilityEnum.Show
 	Return True
 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 	Select Case ViewMode
-		Case Tortenix.Xperios.Core.ViewModeType.Edit
+		Case TortenixCoreEnums.ViewModeType.Edit
 			If RequestConnectionID_TimeInCare = "" Then Return False Else Return True
 		Case Else
 			Return True
@@ -2346,7 +2346,7 @@ Case TortenixCoreEnums.CheckVisibilityEnum.Show
 	Return True
 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 	Select Case ViewMode
-		Case Tortenix.Xperios.Core.ViewModeType.Edit
+		Case TortenixCoreEnums.ViewModeType.Edit
 			If RequestConnectionID_EthnicGroup Is Nothing Then Return False Else Return True
 		Case Else
 			Return True
@@ -2396,7 +2396,7 @@ Case TortenixCoreEnums.CheckVisibilityEnum.Show
 	Return True
 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 	Select Case ViewMode
-		Case Tortenix.Xperios.Core.ViewModeType.Edit
+		Case TortenixCoreEnums.ViewModeType.Edit
 			' The DOB is Nothing when unset or when no connection is selected, and
 			' in Edit mode it is hidden in both cases.
 			If RequestConnectionID_DOB Is Nothing Then Return False Else Return True
@@ -2435,7 +2435,7 @@ Case TortenixCoreEnums.CheckVisibilityEnum.Show
 	Return True
 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 	Select Case ViewMode
-		Case Tortenix.Xperios.Core.ViewModeType.Edit
+		Case TortenixCoreEnums.ViewModeType.Edit
 			If RequestConnectionID_NationalityCode = "" Then Return False Else Return True
 		Case Else
 			Return True
@@ -2472,7 +2472,7 @@ Case TortenixCoreEnums.CheckVisibilityEnum.Show
 	Return True
 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 	Select Case ViewMode
-		Case Tortenix.Xperios.Core.ViewModeType.Edit
+		Case TortenixCoreEnums.ViewModeType.Edit
 			If RequestConnectionID_Gender Is Nothing Then Return False Else Return True
 		Case Else
 			Return True
@@ -2509,7 +2509,7 @@ Case TortenixCoreEnums.CheckVisibilityEnum.Show
 	Return True
 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 	Select Case ViewMode
-		Case Tortenix.Xperios.Core.ViewModeType.Edit
+		Case TortenixCoreEnums.ViewModeType.Edit
 			If RequestConnectionID_Pronouns = "" Then Return False Else Return True
 		Case Else
 			Return True
@@ -2546,7 +2546,7 @@ Case TortenixCoreEnums.CheckVisibilityEnum.Show
 	Return True
 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 	Select Case ViewMode
-		Case Tortenix.Xperios.Core.ViewModeType.Edit
+		Case TortenixCoreEnums.ViewModeType.Edit
 			If RequestConnectionID_GenderSelfIdentify = "" Then Return False Else Return True
 		Case Else
 			Return True
@@ -2583,7 +2583,7 @@ Case TortenixCoreEnums.CheckVisibilityEnum.Show
 	Return True
 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 	Select Case ViewMode
-		Case Tortenix.Xperios.Core.ViewModeType.Edit
+		Case TortenixCoreEnums.ViewModeType.Edit
 			If RequestConnectionID_EthnicitySelfIdentify = "" Then Return False Else Return True
 		Case Else
 			Return True
@@ -2620,7 +2620,7 @@ Case TortenixCoreEnums.CheckVisibilityEnum.Show
 	Return True
 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 	Select Case ViewMode
-		Case Tortenix.Xperios.Core.ViewModeType.Edit
+		Case TortenixCoreEnums.ViewModeType.Edit
 			If RequestConnectionID_RelationshipType Is Nothing Then Return False Else Return True
 		Case Else
 			Return True
@@ -2670,7 +2670,7 @@ Case TortenixCoreEnums.CheckVisibilityEnum.Show
 	Return True
 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 	Select Case ViewMode
-		Case Tortenix.Xperios.Core.ViewModeType.Edit
+		Case TortenixCoreEnums.ViewModeType.Edit
 			' For a Date, Nothing means Date.MinValue, which is also what a
 			' missing connection returns, so the field hides in Edit mode then.
 			If RequestConnectionID_RequestDateTime = Nothing Then Return False Else Return True
@@ -2744,7 +2744,7 @@ Case TortenixCoreEnums.CheckVisibilityEnum.Show
 	Return True
 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 	Select Case ViewMode
-		Case Tortenix.Xperios.Core.ViewModeType.Edit
+		Case TortenixCoreEnums.ViewModeType.Edit
 			If RequestConnectionID_ResourceGroup Is Nothing Then Return False Else Return True
 		Case Else
 			Return True
@@ -2781,7 +2781,7 @@ Case TortenixCoreEnums.CheckVisibilityEnum.Show
 	Return True
 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 	Select Case ViewMode
-		Case Tortenix.Xperios.Core.ViewModeType.Edit
+		Case TortenixCoreEnums.ViewModeType.Edit
 			If RequestConnectionID_ResourceType Is Nothing Then Return False Else Return True
 		Case Else
 			Return True
@@ -2818,7 +2818,7 @@ Case TortenixCoreEnums.CheckVisibilityEnum.Show
 	Return True
 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 	Select Case ViewMode
-		Case Tortenix.Xperios.Core.ViewModeType.Edit
+		Case TortenixCoreEnums.ViewModeType.Edit
 			If RequestConnectionID_ActivityPlan Is Nothing Then Return False Else Return True
 		Case Else
 			Return True
@@ -2855,7 +2855,7 @@ Case TortenixCoreEnums.CheckVisibilityEnum.Show
 	Return True
 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 	Select Case ViewMode
-		Case Tortenix.Xperios.Core.ViewModeType.Edit
+		Case TortenixCoreEnums.ViewModeType.Edit
 			If RequestConnectionID_HireRemission Is Nothing Then Return False Else Return True
 		Case Else
 			Return True

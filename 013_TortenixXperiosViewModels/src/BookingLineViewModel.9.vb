@@ -81,7 +81,7 @@ Partial Public Class BookingLineViewModel
     Public Property PaymentDate7 As Date?
         Get
             ' In design mode a fixed sample date is returned and ItemModel is not read.
-            If Core.Bootstrapper.IsDesignMode Then Return CDate("01-Jan-2000")
+            If Bootstrapper.IsDesignMode Then Return CDate("01-Jan-2000")
             ' Without a record the date reads as empty rather than failing.
             If ItemModel Is Nothing Then Return Nothing
             If ItemModel.PaymentDate7.HasValue = False Then Return Nothing
@@ -209,7 +209,7 @@ Partial Public Class BookingLineViewModel
     Public Property PaymentDate8 As Date?
         Get
             ' Design mode returns a fixed sample date. Without a record the getter returns empty.
-            If Core.Bootstrapper.IsDesignMode Then Return CDate("01-Jan-2000")
+            If Bootstrapper.IsDesignMode Then Return CDate("01-Jan-2000")
             If ItemModel Is Nothing Then Return Nothing
             If ItemModel.PaymentDate8.HasValue = False Then Return Nothing
             Return ItemModel.PaymentDate8
@@ -315,7 +315,7 @@ Partial Public Class BookingLineViewModel
     <VSEditor("tblBookingLine", "PaymentDate9")>
     Public Property PaymentDate9 As Date?
         Get
-            If Core.Bootstrapper.IsDesignMode Then Return CDate("01-Jan-2000")
+            If Bootstrapper.IsDesignMode Then Return CDate("01-Jan-2000")
             If ItemModel Is Nothing Then Return Nothing
             If ItemModel.PaymentDate9.HasValue = False Then Return Nothing
             Return ItemModel.PaymentDate9
@@ -424,7 +424,7 @@ Partial Public Class BookingLineViewModel
     <VSEditor("tblBookingLine", "PaymentDueBy")>
     Public Property PaymentDueBy As Date?
         Get
-            If Core.Bootstrapper.IsDesignMode Then Return CDate("01-Jan-2000")
+            If Bootstrapper.IsDesignMode Then Return CDate("01-Jan-2000")
             If ItemModel Is Nothing Then Return Nothing
             If ItemModel.PaymentDueBy.HasValue = False Then Return Nothing
             Return ItemModel.PaymentDueBy
@@ -518,7 +518,7 @@ Partial Public Class BookingLineViewModel
     <VSEditor("tblBookingLine", "PaymentOptionNo")>
     Public Property PaymentOptionNo As Integer
         Get
-            If Core.Bootstrapper.IsDesignMode Then Return 1
+            If Bootstrapper.IsDesignMode Then Return 1
             If ItemModel Is Nothing Then Return 0
             Return ItemModel.PaymentOptionNo
         End Get
@@ -590,7 +590,7 @@ Partial Public Class BookingLineViewModel
     <VSEditor("tblBookingLine", "PaymentSchedule")>
     Public Property PaymentSchedule As Guid?
         Get
-            If Core.Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
+            If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             If ItemModel Is Nothing Then Return Nothing
             If ItemModel.PaymentSchedule.HasValue = False Then Return Nothing
             Return ItemModel.PaymentSchedule
@@ -682,7 +682,7 @@ Partial Public Class BookingLineViewModel
     <VSEditor("tblBookingLine", "PaymentScheduleLine1")>
     Public Property PaymentScheduleLine1 As Guid?
         Get
-            If Core.Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
+            If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             If ItemModel Is Nothing Then Return Nothing
             If ItemModel.PaymentScheduleLine1.HasValue = False Then Return Nothing
             Return ItemModel.PaymentScheduleLine1
@@ -772,7 +772,7 @@ Partial Public Class BookingLineViewModel
     <VSEditor("tblBookingLine", "PaymentScheduleLine10")>
     Public Property PaymentScheduleLine10 As Guid?
         Get
-            If Core.Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
+            If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             If ItemModel Is Nothing Then Return Nothing
             If ItemModel.PaymentScheduleLine10.HasValue = False Then Return Nothing
             Return ItemModel.PaymentScheduleLine10

@@ -110,7 +110,7 @@ Partial Public Class BookingLineViewModel
 			' A user-defined label wins when UserGetLabelDsc returns True. Otherwise the label
 			' comes from the language strings, with "Academic Year" as the default text.
 			If Me.UserGetLabelDsc("AcademicYear", label) = False Then
-				label = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("AcademicYear", "Academic Year")
+				label = XperiosLanguage.GetLanguageString("AcademicYear", "Academic Year")
 			End If
 
 			Return label
@@ -185,7 +185,7 @@ Partial Public Class BookingLineViewModel
 			' Nothing also matches because VB compares it equal to "".
 			Dim res = UserDefinedToolTip("AcademicYear")
 			If res = "" Then
-				res = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("AcademicYear_ToolTip", "Enter Academic Year")
+				res = XperiosLanguage.GetLanguageString("AcademicYear_ToolTip", "Enter Academic Year")
 			End If
 
 			Return res
@@ -234,7 +234,7 @@ Partial Public Class BookingLineViewModel
 		Get
 			Dim label As String = ""
 			If Me.UserGetLabelDsc("ActivityCode", label) = False Then
-				label = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ActivityCode", "Activity Code")
+				label = XperiosLanguage.GetLanguageString("ActivityCode", "Activity Code")
 			End If
 
 			Return label
@@ -272,7 +272,7 @@ Partial Public Class BookingLineViewModel
 		Get
 			Dim res = UserDefinedToolTip("ActivityCode")
 			If res = "" Then
-				res = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ActivityCode_ToolTip", "Enter Activity Code")
+				res = XperiosLanguage.GetLanguageString("ActivityCode_ToolTip", "Enter Activity Code")
 			End If
 
 			Return res
@@ -320,7 +320,7 @@ Partial Public Class BookingLineViewModel
 		Get
 			Dim label As String = ""
 			If Me.UserGetLabelDsc("ActivityDsc", label) = False Then
-				label = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ActivityDsc", "Activity")
+				label = XperiosLanguage.GetLanguageString("ActivityDsc", "Activity")
 			End If
 
 			Return label
@@ -357,7 +357,7 @@ Partial Public Class BookingLineViewModel
 		Get
 			Dim res = UserDefinedToolTip("ActivityDsc")
 			If res = "" Then
-				res = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ActivityDsc_ToolTip", "Enter Activity")
+				res = XperiosLanguage.GetLanguageString("ActivityDsc_ToolTip", "Enter Activity")
 			End If
 
 			Return res
@@ -408,7 +408,7 @@ Partial Public Class BookingLineViewModel
 		Get
 			Dim label As String = ""
 			If Me.UserGetLabelDsc("ActivityID", label) = False Then
-				label = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ActivityID", "Activity ID")
+				label = XperiosLanguage.GetLanguageString("ActivityID", "Activity ID")
 			End If
 
 			Return label
@@ -462,7 +462,7 @@ Partial Public Class BookingLineViewModel
 		Get
 			Dim res = UserDefinedToolTip("ActivityID")
 			If res = "" Then
-				res = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ActivityID_ToolTip", "Enter Activity ID")
+				res = XperiosLanguage.GetLanguageString("ActivityID_ToolTip", "Enter Activity ID")
 			End If
 
 			Return res
@@ -512,7 +512,7 @@ Partial Public Class BookingLineViewModel
 		Get
 			Dim label As String = ""
 			If Me.UserGetLabelDsc("ActivityRate", label) = False Then
-				label = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ActivityRate", "Activity Rate")
+				label = XperiosLanguage.GetLanguageString("ActivityRate", "Activity Rate")
 			End If
 
 			Return label
@@ -575,7 +575,7 @@ Partial Public Class BookingLineViewModel
 		Get
 			Dim res = UserDefinedToolTip("ActivityRate")
 			If res = "" Then
-				res = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ActivityRate_ToolTip", "Enter Activity Rate")
+				res = XperiosLanguage.GetLanguageString("ActivityRate_ToolTip", "Enter Activity Rate")
 			End If
 
 			Return res
@@ -627,7 +627,7 @@ Partial Public Class BookingLineViewModel
 		Get
 			Dim label As String = ""
 			If Me.UserGetLabelDsc("AdditionalInformationForm", label) = False Then
-				label = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("AdditionalInformationForm", "Additional Information Form")
+				label = XperiosLanguage.GetLanguageString("AdditionalInformationForm", "Additional Information Form")
 			End If
 
 			Return label
@@ -689,7 +689,7 @@ Partial Public Class BookingLineViewModel
 		Get
 			Dim res = UserDefinedToolTip("AdditionalInformationForm")
 			If res = "" Then
-				res = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("AdditionalInformationForm_ToolTip", "Enter Additional Information Form")
+				res = XperiosLanguage.GetLanguageString("AdditionalInformationForm_ToolTip", "Enter Additional Information Form")
 			End If
 
 			Return res
@@ -753,7 +753,7 @@ Partial Public Class BookingLineViewModel
 		Get
 			Dim label As String = ""
 			If Me.UserGetLabelDsc("AdditionalInformationXML", label) = False Then
-				label = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("AdditionalInformationXML", "Additional Information XML")
+				label = XperiosLanguage.GetLanguageString("AdditionalInformationXML", "Additional Information XML")
 			End If
 
 			Return label
@@ -790,7 +790,7 @@ Partial Public Class BookingLineViewModel
 		Get
 			Dim res = UserDefinedToolTip("AdditionalInformationXML")
 			If res = "" Then
-				res = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("AdditionalInformationXML_ToolTip", "Enter Additional Information XML")
+				res = XperiosLanguage.GetLanguageString("AdditionalInformationXML_ToolTip", "Enter Additional Information XML")
 			End If
 
 			Return res
@@ -836,7 +836,7 @@ Partial Public Class BookingLineViewModel
 		Get
 			Dim label As String = ""
 			If Me.UserGetLabelDsc("ApplicantsRequireApproval", label) = False Then
-				label = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ApplicantsRequireApproval", "Applicants Require Approval")
+				label = XperiosLanguage.GetLanguageString("ApplicantsRequireApproval", "Applicants Require Approval")
 			End If
 
 			Return label
@@ -867,7 +867,7 @@ Partial Public Class BookingLineViewModel
 		Get
 			Dim res = UserDefinedToolTip("ApplicantsRequireApproval")
 			If res = "" Then
-				res = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ApplicantsRequireApproval_ToolTip", "Enter Applicants Require Approval")
+				res = XperiosLanguage.GetLanguageString("ApplicantsRequireApproval_ToolTip", "Enter Applicants Require Approval")
 			End If
 
 			Return res
@@ -915,7 +915,7 @@ Partial Public Class BookingLineViewModel
 		Get
 			Dim label As String = ""
 			If Me.UserGetLabelDsc("ApplicantsTeacherEmail", label) = False Then
-				label = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ApplicantsTeacherEmail", "Applicants Teacher Email")
+				label = XperiosLanguage.GetLanguageString("ApplicantsTeacherEmail", "Applicants Teacher Email")
 			End If
 
 			Return label
@@ -951,7 +951,7 @@ Partial Public Class BookingLineViewModel
 		Get
 			Dim res = UserDefinedToolTip("ApplicantsTeacherEmail")
 			If res = "" Then
-				res = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ApplicantsTeacherEmail_ToolTip", "Enter Applicants Teacher Email")
+				res = XperiosLanguage.GetLanguageString("ApplicantsTeacherEmail_ToolTip", "Enter Applicants Teacher Email")
 			End If
 
 			Return res

@@ -59,7 +59,7 @@ Partial Public Class ConfigurationViewModel
             If UserGetLabelDsc("PupilConsent2ServiceType_AllowRequestWithdrawal", Label) = False Then
                 ' The second argument is the English text used when no translation exists for
                 ' the key.
-                Label = Xperios.Language.XperiosLanguage.GetLanguageString("AllowRequestWithdrawal", "Allow Request Withdrawal")
+                Label = XperiosLanguage.GetLanguageString("AllowRequestWithdrawal", "Allow Request Withdrawal")
             End If
             Return Label
         End Get
@@ -95,7 +95,7 @@ Partial Public Class ConfigurationViewModel
         Get
             Dim Label As String = ""
             If UserGetLabelDsc("PupilConsent2ServiceType_AllowRequestModification", Label) = False Then
-                Label = Xperios.Language.XperiosLanguage.GetLanguageString("AllowRequestModification", "Allow Request Modification")
+                Label = XperiosLanguage.GetLanguageString("AllowRequestModification", "Allow Request Modification")
             End If
             Return Label
         End Get
@@ -130,7 +130,7 @@ Partial Public Class ConfigurationViewModel
         Get
             Dim Label As String = ""
             If UserGetLabelDsc("PupilConsent2ServiceType_SLABased", Label) = False Then
-                Label = Xperios.Language.XperiosLanguage.GetLanguageString("SLABased", "SLABased")
+                Label = XperiosLanguage.GetLanguageString("SLABased", "SLABased")
             End If
             Return Label
         End Get
@@ -166,7 +166,7 @@ Partial Public Class ConfigurationViewModel
         Get
             Dim Label As String = ""
             If UserGetLabelDsc("PupilConsent2ServiceType_Area", Label) = False Then
-                Label = Xperios.Language.XperiosLanguage.GetLanguageString("Area", "Area")
+                Label = XperiosLanguage.GetLanguageString("Area", "Area")
             End If
             Return Label
         End Get
@@ -230,7 +230,7 @@ Partial Public Class ConfigurationViewModel
         Get
             Dim Label As String = ""
             If UserGetLabelDsc("PupilConsent2ServiceType_InvoiceFrom", Label) = False Then
-                Label = Xperios.Language.XperiosLanguage.GetLanguageString("InvoiceFrom", "Invoice From")
+                Label = XperiosLanguage.GetLanguageString("InvoiceFrom", "Invoice From")
             End If
             Return Label
         End Get
@@ -271,7 +271,7 @@ Partial Public Class ConfigurationViewModel
         Get
             Dim Label As String = ""
             If UserGetLabelDsc("PupilConsent2ServiceType_ProgressActivitiesToNewActivityPlan", Label) = False Then
-                Label = Xperios.Language.XperiosLanguage.GetLanguageString("ProgressActivitiesToNewActivityPlan", "Progress Activities To New Activity Plan")
+                Label = XperiosLanguage.GetLanguageString("ProgressActivitiesToNewActivityPlan", "Progress Activities To New Activity Plan")
             End If
             Return Label
         End Get
@@ -301,7 +301,7 @@ Partial Public Class ConfigurationViewModel
         Get
             Dim Label As String = ""
             If UserGetLabelDsc("PupilConsent2ServiceType_Archive", Label) = False Then
-                Label = Xperios.Language.XperiosLanguage.GetLanguageString("Archive", "Archive")
+                Label = XperiosLanguage.GetLanguageString("Archive", "Archive")
             End If
             Return Label
         End Get
@@ -342,7 +342,7 @@ Partial Public Class ConfigurationViewModel
         Get
             Dim Label As String = ""
             If UserGetLabelDsc("PupilConsent3ServiceType_ServiceTypeDsc", Label) = False Then
-                Label = Xperios.Language.XperiosLanguage.GetLanguageString("ServiceTypeDsc", "Service Type")
+                Label = XperiosLanguage.GetLanguageString("ServiceTypeDsc", "Service Type")
             End If
             Return Label
         End Get
@@ -383,7 +383,7 @@ Partial Public Class ConfigurationViewModel
         Get
             Dim Label As String = ""
             If UserGetLabelDsc("PupilConsent3ServiceType_ServiceTypeTitle", Label) = False Then
-                Label = Xperios.Language.XperiosLanguage.GetLanguageString("ServiceTypeTitle", "Service Type Title")
+                Label = XperiosLanguage.GetLanguageString("ServiceTypeTitle", "Service Type Title")
             End If
             Return Label
         End Get
@@ -423,7 +423,7 @@ Partial Public Class ConfigurationViewModel
         Get
             Dim Label As String = ""
             If UserGetLabelDsc("PupilConsent3ServiceType_ServiceTypeSubTitle", Label) = False Then
-                Label = Xperios.Language.XperiosLanguage.GetLanguageString("ServiceTypeSubTitle", "Service Type Sub Title")
+                Label = XperiosLanguage.GetLanguageString("ServiceTypeSubTitle", "Service Type Sub Title")
             End If
             Return Label
         End Get
@@ -483,7 +483,7 @@ Partial Public Class ConfigurationViewModel
         Get
             Dim Label As String = ""
             If UserGetLabelDsc("PupilConsent3ServiceType_ServiceTypeCategory", Label) = False Then
-                Label = Xperios.Language.XperiosLanguage.GetLanguageString("ServiceTypeCategory", "Service Type Category")
+                Label = XperiosLanguage.GetLanguageString("ServiceTypeCategory", "Service Type Category")
             End If
             Return Label
         End Get
@@ -521,7 +521,7 @@ Partial Public Class ConfigurationViewModel
         Get
             Dim Label As String = ""
             If UserGetLabelDsc("PupilConsent3ServiceType_ServiceTypeFullDsc", Label) = False Then
-                Label = Xperios.Language.XperiosLanguage.GetLanguageString("ServiceTypeFullDsc", "Service Type Full")
+                Label = XperiosLanguage.GetLanguageString("ServiceTypeFullDsc", "Service Type Full")
             End If
             Return Label
         End Get
@@ -568,7 +568,7 @@ Partial Public Class ConfigurationViewModel
         Get
             Dim Label As String = ""
             If UserGetLabelDsc("PupilConsent3ServiceType_LedgerCode", Label) = False Then
-                Label = Xperios.Language.XperiosLanguage.GetLanguageString("LedgerCode", "Ledger Code")
+                Label = XperiosLanguage.GetLanguageString("LedgerCode", "Ledger Code")
             End If
             Return Label
         End Get
@@ -602,7 +602,7 @@ Partial Public Class ConfigurationViewModel
         Get
             Dim Label As String = ""
             If UserGetLabelDsc("PupilConsent3ServiceType_Department", Label) = False Then
-                Label = Xperios.Language.XperiosLanguage.GetLanguageString("Department", "Department")
+                Label = XperiosLanguage.GetLanguageString("Department", "Department")
             End If
             Return Label
         End Get
@@ -646,7 +646,7 @@ Partial Public Class ConfigurationViewModel
         Get
             Dim Label As String = ""
             If UserGetLabelDsc("PupilConsent3ServiceType_TermsAndConditionsURL", Label) = False Then
-                Label = Xperios.Language.XperiosLanguage.GetLanguageString("TermsAndConditionsURL", "Terms And Conditions URL")
+                Label = XperiosLanguage.GetLanguageString("TermsAndConditionsURL", "Terms And Conditions URL")
             End If
             Return Label
         End Get
@@ -686,7 +686,7 @@ Partial Public Class ConfigurationViewModel
         Get
             Dim Label As String = ""
             If UserGetLabelDsc("PupilConsent3ServiceType_TermsAndConditions", Label) = False Then
-                Label = Xperios.Language.XperiosLanguage.GetLanguageString("TermsAndConditions", "Terms And Conditions")
+                Label = XperiosLanguage.GetLanguageString("TermsAndConditions", "Terms And Conditions")
             End If
             Return Label
         End Get
@@ -730,7 +730,7 @@ Partial Public Class ConfigurationViewModel
         Get
             Dim Label As String = ""
             If UserGetLabelDsc("PupilConsent3ServiceType_FromEmail", Label) = False Then
-                Label = Xperios.Language.XperiosLanguage.GetLanguageString("FromEmail", "From Email")
+                Label = XperiosLanguage.GetLanguageString("FromEmail", "From Email")
             End If
             Return Label
         End Get

@@ -48,7 +48,7 @@ Partial Public Class ConfigurationViewModel
                     ' invoice frequency and teacher activity type use it to hide themselves in
                     ' Inquire mode when they have no value.
                     Select Case Me.ViewMode
-                        Case Tortenix.Xperios.Core.XperiosViewMode.Inquire
+                        Case TortenixCoreEnums.XperiosViewMode.Inquire
                             Return True
                         Case Else
                             Return True
@@ -85,7 +85,7 @@ Partial Public Class ConfigurationViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Tortenix.Xperios.Core.XperiosViewMode.Inquire
+                        Case TortenixCoreEnums.XperiosViewMode.Inquire
                             Return True
                         Case Else
                             Return True
@@ -120,7 +120,7 @@ Partial Public Class ConfigurationViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Tortenix.Xperios.Core.XperiosViewMode.Inquire
+                        Case TortenixCoreEnums.XperiosViewMode.Inquire
                             Return True
                         Case Else
                             Return True
@@ -155,7 +155,7 @@ Partial Public Class ConfigurationViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Tortenix.Xperios.Core.XperiosViewMode.Inquire
+                        Case TortenixCoreEnums.XperiosViewMode.Inquire
                             Return True
                         Case Else
                             Return True
@@ -190,7 +190,7 @@ Partial Public Class ConfigurationViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Tortenix.Xperios.Core.XperiosViewMode.Inquire
+                        Case TortenixCoreEnums.XperiosViewMode.Inquire
                             Return True
                         Case Else
                             Return True
@@ -225,7 +225,7 @@ Partial Public Class ConfigurationViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Tortenix.Xperios.Core.XperiosViewMode.Inquire
+                        Case TortenixCoreEnums.XperiosViewMode.Inquire
                             ' Comparing an Integer with Nothing compares it with 0. So in Inquire
                             ' mode the reminder period is hidden when it is 0, and that includes
                             ' the case where no service type is selected, because the getter
@@ -271,7 +271,7 @@ Partial Public Class ConfigurationViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Tortenix.Xperios.Core.XperiosViewMode.Inquire
+                        Case TortenixCoreEnums.XperiosViewMode.Inquire
                             Return True
                         Case Else
                             Return True
@@ -342,7 +342,7 @@ Partial Public Class ConfigurationViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Tortenix.Xperios.Core.XperiosViewMode.Inquire
+                        Case TortenixCoreEnums.XperiosViewMode.Inquire
                             Return True
                         Case Else
                             Return True
@@ -423,7 +423,7 @@ Partial Public Class ConfigurationViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Tortenix.Xperios.Core.XperiosViewMode.Inquire
+                        Case TortenixCoreEnums.XperiosViewMode.Inquire
                             Return True
                         Case Else
                             Return True
@@ -484,7 +484,7 @@ Partial Public Class ConfigurationViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Tortenix.Xperios.Core.XperiosViewMode.Inquire
+                        Case TortenixCoreEnums.XperiosViewMode.Inquire
                             ' In Visual Basic, = between strings treats Nothing as an empty
                             ' string. This check therefore hides the field in Inquire mode both
                             ' when the code is empty and when no service type is selected and the
@@ -559,7 +559,7 @@ Partial Public Class ConfigurationViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Tortenix.Xperios.Core.XperiosViewMode.Inquire
+                        Case TortenixCoreEnums.XperiosViewMode.Inquire
                             Return True
                         Case Else
                             Return True
@@ -594,7 +594,7 @@ Partial Public Class ConfigurationViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Tortenix.Xperios.Core.XperiosViewMode.Inquire
+                        Case TortenixCoreEnums.XperiosViewMode.Inquire
                             Return True
                         Case Else
                             Return True
@@ -629,7 +629,7 @@ Partial Public Class ConfigurationViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Tortenix.Xperios.Core.XperiosViewMode.Inquire
+                        Case TortenixCoreEnums.XperiosViewMode.Inquire
                             Return True
                         Case Else
                             Return True
@@ -664,7 +664,7 @@ Partial Public Class ConfigurationViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Tortenix.Xperios.Core.XperiosViewMode.Inquire
+                        Case TortenixCoreEnums.XperiosViewMode.Inquire
                             Return True
                         Case Else
                             Return True
@@ -699,7 +699,7 @@ Partial Public Class ConfigurationViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Tortenix.Xperios.Core.XperiosViewMode.Inquire
+                        Case TortenixCoreEnums.XperiosViewMode.Inquire
                             Return True
                         Case Else
                             Return True
@@ -736,7 +736,7 @@ Partial Public Class ConfigurationViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Tortenix.Xperios.Core.XperiosViewMode.Inquire
+                        Case TortenixCoreEnums.XperiosViewMode.Inquire
                             ' In Inquire mode the teacher activity type is hidden only when it has
                             ' no value, which covers the case where no service type is selected.
                             ' The design-mode getter always returns a Guid, so HasValue is True
@@ -779,7 +779,7 @@ Partial Public Class ConfigurationViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Tortenix.Xperios.Core.XperiosViewMode.Inquire
+                        Case TortenixCoreEnums.XperiosViewMode.Inquire
                             Return True
                         Case Else
                             Return True

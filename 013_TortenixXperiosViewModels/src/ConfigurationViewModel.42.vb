@@ -17,7 +17,7 @@ Partial Public Class ConfigurationViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          If ViewMode = DataProxy.DefaultQueries.ViewModeEnum.View Then
+          If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
             ' In VB, comparing Nothing with "" gives True, so in view mode the subtitle is
             ' hidden both when the service type lookup is missing and when the text is empty.
             If PupilConsent5ServiceType_ServiceTypeSubTitle = "" Then
@@ -94,7 +94,7 @@ Partial Public Class ConfigurationViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          If ViewMode = DataProxy.DefaultQueries.ViewModeEnum.View Then
+          If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
             Return True
           Else
             Return True
@@ -142,7 +142,7 @@ Partial Public Class ConfigurationViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          If ViewMode = DataProxy.DefaultQueries.ViewModeEnum.View Then
+          If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
             ' Nothing and "" both hide the description in view mode.
             If PupilConsent5ServiceType_ServiceTypeFullDsc = "" Then
               Return False
@@ -196,7 +196,7 @@ Partial Public Class ConfigurationViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          If ViewMode = DataProxy.DefaultQueries.ViewModeEnum.View Then
+          If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
             Return True
           Else
             Return True
@@ -242,7 +242,7 @@ Partial Public Class ConfigurationViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          If ViewMode = DataProxy.DefaultQueries.ViewModeEnum.View Then
+          If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
             ' Department is nullable, so in view mode it is hidden when the lookup is missing or
             ' holds no department. In edit mode it stays visible so a value can be entered.
             If Not PupilConsent5ServiceType_Department.HasValue Then
@@ -293,7 +293,7 @@ Partial Public Class ConfigurationViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          If ViewMode = DataProxy.DefaultQueries.ViewModeEnum.View Then
+          If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
             ' In view mode the URL row is hidden when there is no URL, whether the value is
             ' Nothing or "".
             If PupilConsent5ServiceType_TermsAndConditionsURL = "" Then
@@ -343,7 +343,7 @@ Partial Public Class ConfigurationViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          If ViewMode = DataProxy.DefaultQueries.ViewModeEnum.View Then
+          If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
             ' Nothing and "" both hide the terms text in view mode.
             If PupilConsent5ServiceType_TermsAndConditions = "" Then
               Return False
@@ -392,7 +392,7 @@ Partial Public Class ConfigurationViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          If ViewMode = DataProxy.DefaultQueries.ViewModeEnum.View Then
+          If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
             ' A missing or empty phone number hides the row in view mode only.
             If PupilConsent5ServiceType_EnquiryTelNo = "" Then
               Return False
@@ -441,7 +441,7 @@ Partial Public Class ConfigurationViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          If ViewMode = DataProxy.DefaultQueries.ViewModeEnum.View Then
+          If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
             ' A missing or empty sender address hides the row in view mode only.
             If PupilConsent5ServiceType_FromEmail = "" Then
               Return False
@@ -490,7 +490,7 @@ Partial Public Class ConfigurationViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          If ViewMode = DataProxy.DefaultQueries.ViewModeEnum.View Then
+          If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
             ' A missing or empty reply address hides the row in view mode only.
             If PupilConsent5ServiceType_ReplyEmail = "" Then
               Return False
@@ -544,7 +544,7 @@ Partial Public Class ConfigurationViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          If ViewMode = DataProxy.DefaultQueries.ViewModeEnum.View Then
+          If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
             Return True
           Else
             Return True
@@ -593,7 +593,7 @@ Partial Public Class ConfigurationViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          If ViewMode = DataProxy.DefaultQueries.ViewModeEnum.View Then
+          If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
             Return True
           Else
             Return True
@@ -637,7 +637,7 @@ Partial Public Class ConfigurationViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          If ViewMode = DataProxy.DefaultQueries.ViewModeEnum.View Then
+          If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
             ' Nothing and "" both hide the offer period text in view mode.
             If PupilConsent5ServiceType_OfferOpenPeriodText = "" Then
               Return False
@@ -691,7 +691,7 @@ Partial Public Class ConfigurationViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          If ViewMode = DataProxy.DefaultQueries.ViewModeEnum.View Then
+          If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
             Return True
           Else
             Return True
@@ -740,7 +740,7 @@ Partial Public Class ConfigurationViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          If ViewMode = DataProxy.DefaultQueries.ViewModeEnum.View Then
+          If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
             Return True
           Else
             Return True
@@ -784,7 +784,7 @@ Partial Public Class ConfigurationViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          If ViewMode = DataProxy.DefaultQueries.ViewModeEnum.View Then
+          If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
             ' Nothing and "" both hide the invite period text in view mode.
             If PupilConsent5ServiceType_InviteOpenPeriodText = "" Then
               Return False
@@ -837,7 +837,7 @@ Partial Public Class ConfigurationViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          If ViewMode = DataProxy.DefaultQueries.ViewModeEnum.View Then
+          If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
             Return True
           Else
             Return True
@@ -884,7 +884,7 @@ Partial Public Class ConfigurationViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          If ViewMode = DataProxy.DefaultQueries.ViewModeEnum.View Then
+          If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
             ' In view mode the manager row is hidden when no manager is set. Edit mode keeps it
             ' visible so one can be chosen.
             If Not PupilConsent5ServiceType_Manager.HasValue Then

@@ -82,7 +82,7 @@ Partial Public Class ConfigurationViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.ViewModeEnum.Add
+                        Case TortenixCoreEnums.ViewModeEnum.Add
                             ' In Add mode an unset field is hidden. VB string comparison
                             ' treats Nothing as equal to "", so this is False both when the
                             ' lookup is Nothing and when the stored code is empty.
@@ -173,7 +173,7 @@ Partial Public Class ConfigurationViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.ViewModeEnum.Add
+                        Case TortenixCoreEnums.ViewModeEnum.Add
                             ' In Add mode the text is shown only when it is non-empty. Nothing
                             ' counts as empty in this comparison.
                             Return PupilConsent5ServiceType_RequestChangeInfoText <> ""
@@ -398,7 +398,7 @@ Partial Public Class ConfigurationViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.ViewModeEnum.Add
+                        Case TortenixCoreEnums.ViewModeEnum.Add
                             ' Area is a nullable Guid. In Add mode it is shown only when an
                             ' area is set.
                             Return PupilConsent5ServiceType_Area IsNot Nothing
@@ -462,7 +462,7 @@ Partial Public Class ConfigurationViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.ViewModeEnum.Add
+                        Case TortenixCoreEnums.ViewModeEnum.Add
                             ' In Add mode the date is shown only once it is set. Nothing hides
                             ' it.
                             Return PupilConsent5ServiceType_InvoiceFrom IsNot Nothing
@@ -605,7 +605,7 @@ Partial Public Class ConfigurationViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.ViewModeEnum.Add
+                        Case TortenixCoreEnums.ViewModeEnum.Add
                             ' In Add mode the name is shown only when it is non-empty. Nothing
                             ' counts as empty here.
                             Return PupilConsent6ServiceType_ServiceTypeDsc <> ""
@@ -651,7 +651,7 @@ Partial Public Class ConfigurationViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.ViewModeEnum.Add
+                        Case TortenixCoreEnums.ViewModeEnum.Add
                             ' In Add mode the title is shown only when it is non-empty.
                             Return PupilConsent6ServiceType_ServiceTypeTitle <> ""
                         Case Else
@@ -696,7 +696,7 @@ Partial Public Class ConfigurationViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.ViewModeEnum.Add
+                        Case TortenixCoreEnums.ViewModeEnum.Add
                             ' In Add mode the subtitle is shown only when it is non-empty.
                             Return PupilConsent6ServiceType_ServiceTypeSubTitle <> ""
                         Case Else
@@ -801,7 +801,7 @@ Partial Public Class ConfigurationViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.ViewModeEnum.Add
+                        Case TortenixCoreEnums.ViewModeEnum.Add
                             ' In Add mode the full description is shown only when it is
                             ' non-empty.
                             Return PupilConsent6ServiceType_ServiceTypeFullDsc <> ""

@@ -80,7 +80,7 @@ Partial Public Class ConfigurationViewModel
                     ' User code did not specify a visibility.
                     ' Determine based on view mode.
                     Select Case ViewMode
-                        Case Core.ModelListing.RecordCardModeEnum.Create, Core.ModelListing.RecordCardModeEnum.Edit
+                        Case TortenixCoreEnums.RecordCardModeEnum.Create, TortenixCoreEnums.RecordCardModeEnum.Edit
                             ' By default, property always visible
                             ' while a record is being created and edited.
                             Return True
@@ -173,7 +173,7 @@ Partial Public Class ConfigurationViewModel
                         ' is Nothing, so both an empty and a Nothing code hide the field here. A
                         ' single space is not equal to "" and stays visible. Only View mode hides
                         ' it; Create, Edit and any other mode fall to Case Else and show it.
-                        Case Core.ModelListing.RecordCardModeEnum.View
+                        Case TortenixCoreEnums.RecordCardModeEnum.View
                             ' By default, property is visible
                             ' only if it has a defined value.
                             If Me.CountryCode = "" Then
@@ -260,7 +260,7 @@ Partial Public Class ConfigurationViewModel
                     Select Case ViewMode
                         ' An empty or Nothing county is hidden in View mode; every other mode
                         ' shows the field.
-                        Case Core.ModelListing.RecordCardModeEnum.View
+                        Case TortenixCoreEnums.RecordCardModeEnum.View
                             ' By default, property is visible
                             ' only if it has a defined value.
                             If Me.County = "" Then
@@ -346,7 +346,7 @@ Partial Public Class ConfigurationViewModel
                     ' User code did not specify a visibility.
                     ' Determine based on view mode.
                     Select Case ViewMode
-                        Case Core.ModelListing.RecordCardModeEnum.Create, Core.ModelListing.RecordCardModeEnum.Edit
+                        Case TortenixCoreEnums.RecordCardModeEnum.Create, TortenixCoreEnums.RecordCardModeEnum.Edit
                             ' By default, property always visible
                             ' while a record is being created and edited.
                             Return True
@@ -431,7 +431,7 @@ Partial Public Class ConfigurationViewModel
                     ' Determine based on view mode.
                     Select Case ViewMode
                         ' An empty or Nothing culture code is hidden in View mode only.
-                        Case Core.ModelListing.RecordCardModeEnum.View
+                        Case TortenixCoreEnums.RecordCardModeEnum.View
                             ' By default, property is visible
                             ' only if it has a defined value.
                             If Me.CultureCode = "" Then
@@ -590,7 +590,7 @@ Partial Public Class ConfigurationViewModel
                     Select Case ViewMode
                         ' View mode hides the field while no date is set. Create, Edit and other
                         ' modes always show it, so the checkbox stays reachable.
-                        Case Core.ModelListing.RecordCardModeEnum.View
+                        Case TortenixCoreEnums.RecordCardModeEnum.View
                             ' By default, property is visible
                             ' only if it has a defined value.
                             If Me.CurrentPayclaimPeriodEnds.HasValue = False Then
@@ -676,7 +676,7 @@ Partial Public Class ConfigurationViewModel
                     ' Determine based on view mode.
                     Select Case ViewMode
                         ' An empty or Nothing email is hidden in View mode only.
-                        Case Core.ModelListing.RecordCardModeEnum.View
+                        Case TortenixCoreEnums.RecordCardModeEnum.View
                             ' By default, property is visible
                             ' only if it has a defined value.
                             If Me.DataPublishEmail = "" Then
@@ -762,7 +762,7 @@ Partial Public Class ConfigurationViewModel
                     ' Determine based on view mode.
                     Select Case ViewMode
                         ' An empty or Nothing folder is hidden in View mode only.
-                        Case Core.ModelListing.RecordCardModeEnum.View
+                        Case TortenixCoreEnums.RecordCardModeEnum.View
                             ' By default, property is visible
                             ' only if it has a defined value.
                             If Me.DataShareFolder = "" Then
@@ -848,7 +848,7 @@ Partial Public Class ConfigurationViewModel
                     ' Determine based on view mode.
                     Select Case ViewMode
                         ' Empty or Nothing text is hidden in View mode only.
-                        Case Core.ModelListing.RecordCardModeEnum.View
+                        Case TortenixCoreEnums.RecordCardModeEnum.View
                             ' By default, property is visible
                             ' only if it has a defined value.
                             If Me.DBSInfoText = "" Then
@@ -934,7 +934,7 @@ Partial Public Class ConfigurationViewModel
                     ' User code did not specify a visibility.
                     ' Determine based on view mode.
                     Select Case ViewMode
-                        Case Core.ModelListing.RecordCardModeEnum.Create, Core.ModelListing.RecordCardModeEnum.Edit
+                        Case TortenixCoreEnums.RecordCardModeEnum.Create, TortenixCoreEnums.RecordCardModeEnum.Edit
                             ' By default, property always visible
                             ' while a record is being created and edited.
                             Return True
@@ -1017,7 +1017,7 @@ Partial Public Class ConfigurationViewModel
                     ' User code did not specify a visibility.
                     ' Determine based on view mode.
                     Select Case ViewMode
-                        Case Core.ModelListing.RecordCardModeEnum.Create, Core.ModelListing.RecordCardModeEnum.Edit
+                        Case TortenixCoreEnums.RecordCardModeEnum.Create, TortenixCoreEnums.RecordCardModeEnum.Edit
                             ' By default, property always visible
                             ' while a record is being created and edited.
                             Return True
@@ -1102,7 +1102,7 @@ Partial Public Class ConfigurationViewModel
                     ' Determine based on view mode.
                     Select Case ViewMode
                         ' An empty or Nothing link is hidden in View mode only.
-                        Case Core.ModelListing.RecordCardModeEnum.View
+                        Case TortenixCoreEnums.RecordCardModeEnum.View
                             ' By default, property is visible
                             ' only if it has a defined value.
                             If Me.DDMandateFormLink = "" Then
@@ -1190,7 +1190,7 @@ Partial Public Class ConfigurationViewModel
                     Select Case ViewMode
                         ' In View mode only exactly 0 hides the field. Negative values such as -1
                         ' and all positive values stay visible.
-                        Case Core.ModelListing.RecordCardModeEnum.View
+                        Case TortenixCoreEnums.RecordCardModeEnum.View
                             ' By default, property is visible
                             ' only if it has a defined value.
                             If Me.DebtorOrganisationReminderPeriod = 0 Then

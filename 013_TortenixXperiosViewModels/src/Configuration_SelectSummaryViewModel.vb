@@ -35,7 +35,7 @@ Partial Public Class Configuration_SelectSummaryViewModel
         Get
             ' Design mode is checked before the model, so the designer gets a fixed False without
             ' needing a model. That matches the result when no model is set.
-            If Xperios.Bootstrapper.IsDesignMode = True Then
+            If Bootstrapper.IsDesignMode = True Then
                 Return False
             ElseIf Me.ItemModel IsNot Nothing Then
                 Return Me.ItemModel.AllowCreditReallocation
@@ -128,7 +128,7 @@ Partial Public Class Configuration_SelectSummaryViewModel
     <VSEditor("tblConfiguration", "AllowNotCurrentlyAtSchool")>
     Public Property AllowNotCurrentlyAtSchool As Boolean
         Get
-            If Xperios.Bootstrapper.IsDesignMode = True Then
+            If Bootstrapper.IsDesignMode = True Then
                 Return False
             ElseIf Me.ItemModel IsNot Nothing Then
                 Return Me.ItemModel.AllowNotCurrentlyAtSchool
@@ -208,7 +208,7 @@ Partial Public Class Configuration_SelectSummaryViewModel
     <VSEditor("tblConfiguration", "AllowTransactionDeletion")>
     Public Property AllowTransactionDeletion As Boolean
         Get
-            If Xperios.Bootstrapper.IsDesignMode = True Then
+            If Bootstrapper.IsDesignMode = True Then
                 Return False
             ElseIf Me.ItemModel IsNot Nothing Then
                 Return Me.ItemModel.AllowTransactionDeletion
@@ -284,7 +284,7 @@ Partial Public Class Configuration_SelectSummaryViewModel
     <VSEditor("tblConfiguration", "ApplySiblingDiscountAcrossAll")>
     Public Property ApplySiblingDiscountAcrossAll As Boolean
         Get
-            If Xperios.Bootstrapper.IsDesignMode = True Then
+            If Bootstrapper.IsDesignMode = True Then
                 Return False
             ElseIf Me.ItemModel IsNot Nothing Then
                 Return Me.ItemModel.ApplySiblingDiscountAcrossAll
@@ -360,7 +360,7 @@ Partial Public Class Configuration_SelectSummaryViewModel
     <VSEditor("tblConfiguration", "ApplySiblingDiscountAcrossGroupsAndTuition")>
     Public Property ApplySiblingDiscountAcrossGroupsAndTuition As Boolean
         Get
-            If Xperios.Bootstrapper.IsDesignMode = True Then
+            If Bootstrapper.IsDesignMode = True Then
                 Return False
             ElseIf Me.ItemModel IsNot Nothing Then
                 Return Me.ItemModel.ApplySiblingDiscountAcrossGroupsAndTuition
@@ -436,7 +436,7 @@ Partial Public Class Configuration_SelectSummaryViewModel
     <VSEditor("tblConfiguration", "ApplySiblingDiscountAcrossTuition")>
     Public Property ApplySiblingDiscountAcrossTuition As Boolean
         Get
-            If Xperios.Bootstrapper.IsDesignMode = True Then
+            If Bootstrapper.IsDesignMode = True Then
                 Return False
             ElseIf Me.ItemModel IsNot Nothing Then
                 Return Me.ItemModel.ApplySiblingDiscountAcrossTuition
@@ -512,7 +512,7 @@ Partial Public Class Configuration_SelectSummaryViewModel
     <VSEditor("tblConfiguration", "ApplySiblingDiscountToFirstSibling")>
     Public Property ApplySiblingDiscountToFirstSibling As Boolean
         Get
-            If Xperios.Bootstrapper.IsDesignMode = True Then
+            If Bootstrapper.IsDesignMode = True Then
                 Return False
             ElseIf Me.ItemModel IsNot Nothing Then
                 Return Me.ItemModel.ApplySiblingDiscountToFirstSibling
@@ -588,7 +588,7 @@ Partial Public Class Configuration_SelectSummaryViewModel
     <VSEditor("tblConfiguration", "AutoGenerateRefunds")>
     Public Property AutoGenerateRefunds As Boolean
         Get
-            If Xperios.Bootstrapper.IsDesignMode = True Then
+            If Bootstrapper.IsDesignMode = True Then
                 Return False
             ElseIf Me.ItemModel IsNot Nothing Then
                 Return Me.ItemModel.AutoGenerateRefunds
@@ -664,7 +664,7 @@ Partial Public Class Configuration_SelectSummaryViewModel
     <VSEditor("tblConfiguration", "BillSchoolsByFinancialYear")>
     Public Property BillSchoolsByFinancialYear As Boolean
         Get
-            If Xperios.Bootstrapper.IsDesignMode = True Then
+            If Bootstrapper.IsDesignMode = True Then
                 Return False
             ElseIf Me.ItemModel IsNot Nothing Then
                 Return Me.ItemModel.BillSchoolsByFinancialYear
@@ -740,7 +740,7 @@ Partial Public Class Configuration_SelectSummaryViewModel
     <VSEditor("tblConfiguration", "BusinessName", MaxLength:=128)>
     Public Property BusinessName As String
         Get
-            If Xperios.Bootstrapper.IsDesignMode = True Then
+            If Bootstrapper.IsDesignMode = True Then
                 ' The placeholder text is non-empty, so BusinessName_Visible stays true in view
                 ' mode 0 inside the designer.
                 Return "(BusinessName Value)"
@@ -839,7 +839,7 @@ Partial Public Class Configuration_SelectSummaryViewModel
     <VSEditor("tblConfiguration", "CalculateTeacherTravel")>
     Public Property CalculateTeacherTravel As Byte
         Get
-            If Xperios.Bootstrapper.IsDesignMode = True Then
+            If Bootstrapper.IsDesignMode = True Then
                 ' Design mode shows 1, while a row without a model reports 0.
                 Return 1
             ElseIf Me.ItemModel IsNot Nothing Then
@@ -919,7 +919,7 @@ Partial Public Class Configuration_SelectSummaryViewModel
     <VSEditor("tblConfiguration", "CalculationOrder")>
     Public Property CalculationOrder As Integer
         Get
-            If Xperios.Bootstrapper.IsDesignMode = True Then
+            If Bootstrapper.IsDesignMode = True Then
                 ' Design mode returns 1 rather than 0, so CalculationOrder_Visible does not hide
                 ' the field in the designer.
                 Return 1

@@ -114,9 +114,9 @@ Public Class ConsultationEventBooking_SendRemindersViewModel
             Select Case MyBase.UserCodeCheckVisibility(NameOf(BusinessName))
                 ' User code decides first. Hide and Show return at once and skip the empty-value
                 ' rule below.
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
                 ' Any result other than Hide, Show or Default hides the field. Default has an
                 ' empty body, so it leaves the Select and falls through to the view-mode rule
                 ' below.
@@ -201,9 +201,9 @@ Public Class ConsultationEventBooking_SendRemindersViewModel
                 ' With Default, the EditView check below has an empty body, so this key field
                 ' stays visible in every view mode. Unlike the text fields, it has no list-view
                 ' rule.
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
                 Case Else : Return False
             End Select
 
@@ -273,9 +273,9 @@ Public Class ConsultationEventBooking_SendRemindersViewModel
 
             ' User Platform Code
             Select Case MyBase.UserCodeCheckVisibility(NameOf(ConsultationEventDsc))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
                 Case Else : Return False
             End Select
 
@@ -346,9 +346,9 @@ Public Class ConsultationEventBooking_SendRemindersViewModel
 
             ' User Platform Code
             Select Case MyBase.UserCodeCheckVisibility(NameOf(ContactEmail))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
                 Case Else : Return False
             End Select
 
@@ -420,9 +420,9 @@ Public Class ConsultationEventBooking_SendRemindersViewModel
 
             ' User Platform Code
             Select Case MyBase.UserCodeCheckVisibility(NameOf(ContactFirstName))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
                 Case Else : Return False
             End Select
 
@@ -496,9 +496,9 @@ Public Class ConsultationEventBooking_SendRemindersViewModel
             Select Case MyBase.UserCodeCheckVisibility(NameOf(ContactID))
                 ' As with ConsultationEventBooking, the EditView block below is empty. Under
                 ' Default this field is visible in every view mode.
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
                 Case Else : Return False
             End Select
 
@@ -567,9 +567,9 @@ Public Class ConsultationEventBooking_SendRemindersViewModel
 
             ' User Platform Code
             Select Case MyBase.UserCodeCheckVisibility(NameOf(ContactLastName))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
                 Case Else : Return False
             End Select
 
@@ -641,9 +641,9 @@ Public Class ConsultationEventBooking_SendRemindersViewModel
 
             ' User Platform Code
             Select Case MyBase.UserCodeCheckVisibility(NameOf(EmailAddress))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
                 Case Else : Return False
             End Select
 
@@ -765,9 +765,9 @@ Public Class ConsultationEventBooking_SendRemindersViewModel
 
             ' User Platform Code
             Select Case MyBase.UserCodeCheckVisibility(NameOf(StartDateTime))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
                 Case Else : Return False
             End Select
 
@@ -838,9 +838,9 @@ Public Class ConsultationEventBooking_SendRemindersViewModel
 
             ' User Platform Code
             Select Case MyBase.UserCodeCheckVisibility(NameOf(TeacherFirstName))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
                 Case Else : Return False
             End Select
 
@@ -912,9 +912,9 @@ Public Class ConsultationEventBooking_SendRemindersViewModel
 
             ' User Platform Code
             Select Case MyBase.UserCodeCheckVisibility(NameOf(TeacherLastName))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
                 Case Else : Return False
             End Select
 
@@ -985,9 +985,9 @@ Public Class ConsultationEventBooking_SendRemindersViewModel
 
             ' User Platform Code
             Select Case MyBase.UserCodeCheckVisibility(NameOf(TelNo))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
                 Case Else : Return False
             End Select
 

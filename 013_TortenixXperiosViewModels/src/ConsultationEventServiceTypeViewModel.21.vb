@@ -23,7 +23,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' Only full view hides an empty field. Every other view mode shows the field
                     ' whatever its value, so the slot stays in the layout.
-                    If Me.ViewMode = Core.ViewModelBase.ViewModes.Full Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModes.Full Then
                         ' Only Nothing hides this field in full view. No empty-string test is made
                         ' here.
                         If Me.TeacherID_LastObservation1 Is Nothing Then Return False Else Return True
@@ -78,7 +78,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Core.ViewModelBase.ViewModes.Full Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModes.Full Then
                         ' In Visual Basic, = treats a Nothing string as equal to "". So this also
                         ' hides the field when no teacher lookup is loaded and the getter returned
                         ' Nothing. A value made only of spaces is not equal to "" and stays
@@ -121,7 +121,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Core.ViewModelBase.ViewModes.Full Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModes.Full Then
                         ' The same Nothing-equals-"" rule applies here: a missing teacher lookup
                         ' and an empty note both hide the field in full view.
                         If Me.TeacherID_ObservationNotes = "" Then Return False Else Return True
@@ -183,7 +183,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Core.ViewModelBase.ViewModes.Full Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModes.Full Then
                         ' The value is a nullable Date, so emptiness is tested with Is Nothing
                         ' rather than by comparing with "".
                         If Me.TeacherID_PLIExpires Is Nothing Then Return False Else Return True
@@ -224,7 +224,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Core.ViewModelBase.ViewModes.Full Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModes.Full Then
                         ' A missing lookup or an empty PLINotes value hides the field in full
                         ' view. Whitespace-only text still shows.
                         If Me.TeacherID_PLINotes = "" Then Return False Else Return True
@@ -266,7 +266,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Core.ViewModelBase.ViewModes.Full Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModes.Full Then
                         ' Emergency contact fields follow the same rule. In full view each hides
                         ' on its own when empty, so a partly filled contact shows only the parts
                         ' that are present.
@@ -305,7 +305,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Core.ViewModelBase.ViewModes.Full Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModes.Full Then
                         If Me.TeacherID_EmergencyContactTelNo = "" Then Return False Else Return True
                     Else
                         Return True
@@ -343,7 +343,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Core.ViewModelBase.ViewModes.Full Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModes.Full Then
                         If Me.TeacherID_EmergencyContactEmail = "" Then Return False Else Return True
                     Else
                         Return True
@@ -373,7 +373,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' Archive makes no emptiness test, so under Notspecified it shows in every
                     ' view mode.
-                    If Me.ViewMode = Core.ViewModelBase.ViewModes.Full Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModes.Full Then
                         Return True
                     Else
                         Return True
@@ -413,7 +413,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Core.ViewModelBase.ViewModes.Full Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModes.Full Then
                         If Me.TeacherID_Title = "" Then Return False Else Return True
                     Else
                         Return True
@@ -449,7 +449,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Core.ViewModelBase.ViewModes.Full Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModes.Full Then
                         If Me.TeacherID_FirstName = "" Then Return False Else Return True
                     Else
                         Return True
@@ -486,7 +486,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Core.ViewModelBase.ViewModes.Full Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModes.Full Then
                         If Me.TeacherID_LastName = "" Then Return False Else Return True
                     Else
                         Return True
@@ -523,7 +523,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Core.ViewModelBase.ViewModes.Full Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModes.Full Then
                         If Me.TeacherID_Email = "" Then Return False Else Return True
                     Else
                         Return True
@@ -560,7 +560,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Core.ViewModelBase.ViewModes.Full Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModes.Full Then
                         If Me.TeacherID_WorkEmail = "" Then Return False Else Return True
                     Else
                         Return True
@@ -597,7 +597,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Core.ViewModelBase.ViewModes.Full Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModes.Full Then
                         If Me.TeacherID_Mobile1 = "" Then Return False Else Return True
                     Else
                         Return True
@@ -634,7 +634,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Core.ViewModelBase.ViewModes.Full Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModes.Full Then
                         If Me.TeacherID_AddressLine1 = "" Then Return False Else Return True
                     Else
                         Return True
@@ -671,7 +671,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Core.ViewModelBase.ViewModes.Full Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModes.Full Then
                         If Me.TeacherID_AddressLine2 = "" Then Return False Else Return True
                     Else
                         Return True
@@ -708,7 +708,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Core.ViewModelBase.ViewModes.Full Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModes.Full Then
                         If Me.TeacherID_Town = "" Then Return False Else Return True
                     Else
                         Return True
@@ -744,7 +744,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Core.ViewModelBase.ViewModes.Full Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModes.Full Then
                         If Me.TeacherID_County = "" Then Return False Else Return True
                     Else
                         Return True
@@ -780,7 +780,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Core.ViewModelBase.ViewModes.Full Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModes.Full Then
                         If Me.TeacherID_PostCode = "" Then Return False Else Return True
                     Else
                         Return True
@@ -815,7 +815,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Core.ViewModelBase.ViewModes.Full Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModes.Full Then
                         ' The value is a nullable Guid, so only Nothing hides it in full view.
                         If Me.TeacherID_ZendevioContactID Is Nothing Then Return False Else Return True
                     Else

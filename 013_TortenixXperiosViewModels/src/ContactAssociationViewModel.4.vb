@@ -21,7 +21,7 @@ Partial Public Class ContactAssociationViewModel
             ' In design mode no contact is loaded, so a fixed sample value is returned to give the
             ' designer something to render. The sample is non-null, so the edit-mode visibility
             ' rule below shows the field in the designer.
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 ' This is only reached in design mode, and the text becomes a Date through Visual
                 ' Basic's implicit conversion.
                 Return "01-Jan-2000"
@@ -111,7 +111,7 @@ Partial Public Class ContactAssociationViewModel
     <VSEditor("", "UserArchive")>
     Public ReadOnly Property ChildContactID_UserArchive As Boolean
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return False
             Else
                 Return Me.ChildContactID_ContactLK?.UserArchive
@@ -158,7 +158,7 @@ Partial Public Class ContactAssociationViewModel
     <VSEditor("", "DebtorArchive")>
     Public ReadOnly Property ChildContactID_DebtorArchive As Boolean
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return False
             Else
                 Return Me.ChildContactID_ContactLK?.DebtorArchive
@@ -201,7 +201,7 @@ Partial Public Class ContactAssociationViewModel
     <VSEditor("", "SchoolArchive")>
     Public ReadOnly Property ChildContactID_SchoolArchive As Boolean
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return False
             Else
                 Return Me.ChildContactID_ContactLK?.SchoolArchive
@@ -244,7 +244,7 @@ Partial Public Class ContactAssociationViewModel
     <VSEditor("", "CentreArchive")>
     Public ReadOnly Property ChildContactID_CentreArchive As Boolean
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return False
             Else
                 Return Me.ChildContactID_ContactLK?.CentreArchive
@@ -287,7 +287,7 @@ Partial Public Class ContactAssociationViewModel
     <VSEditor("", "TeacherArchive")>
     Public ReadOnly Property ChildContactID_TeacherArchive As Boolean
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return False
             Else
                 Return Me.ChildContactID_ContactLK?.TeacherArchive
@@ -330,7 +330,7 @@ Partial Public Class ContactAssociationViewModel
     <VSEditor("", "BookerArchive")>
     Public ReadOnly Property ChildContactID_BookerArchive As Boolean
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return False
             Else
                 Return Me.ChildContactID_ContactLK?.BookerArchive
@@ -373,7 +373,7 @@ Partial Public Class ContactAssociationViewModel
     <VSEditor("", "PupilArchive")>
     Public ReadOnly Property ChildContactID_PupilArchive As Boolean
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return False
             Else
                 Return Me.ChildContactID_ContactLK?.PupilArchive
@@ -416,7 +416,7 @@ Partial Public Class ContactAssociationViewModel
     <VSEditor("", "RepairerArchive")>
     Public ReadOnly Property ChildContactID_RepairerArchive As Boolean
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return False
             Else
                 Return Me.ChildContactID_ContactLK?.RepairerArchive
@@ -459,7 +459,7 @@ Partial Public Class ContactAssociationViewModel
     <VSEditor("", "CustomerArchive")>
     Public ReadOnly Property ChildContactID_CustomerArchive As Boolean
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return False
             Else
                 Return Me.ChildContactID_ContactLK?.CustomerArchive
@@ -507,7 +507,7 @@ Partial Public Class ContactAssociationViewModel
     <VSEditor("", "AccountNo", MaxLength:=30)>
     Public ReadOnly Property ChildContactID_AccountNo As String
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "(AccountNo Value)"
             Else
                 ' This is Nothing when no child contact is linked.
@@ -553,7 +553,7 @@ Partial Public Class ContactAssociationViewModel
     <VSEditor("", "CustomerNo")>
     Public ReadOnly Property ChildContactID_CustomerNo As Integer
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 ' A non-zero sample keeps the field visible in the designer under the edit-mode
                 ' rule.
                 Return 1
@@ -604,7 +604,7 @@ Partial Public Class ContactAssociationViewModel
     <VSEditor("tblSchool", "SchoolArea")>
     Public ReadOnly Property ChildContactID_SchoolArea As Guid?
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
                 Return Me.ChildContactID_ContactLK?.SchoolArea
@@ -649,7 +649,7 @@ Partial Public Class ContactAssociationViewModel
     <VSEditor("tblSchool", "CentreArea")>
     Public ReadOnly Property ChildContactID_CentreArea As Guid?
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
                 Return Me.ChildContactID_ContactLK?.CentreArea
@@ -693,7 +693,7 @@ Partial Public Class ContactAssociationViewModel
     <VSEditor("tblSchool", "TeacherArea")>
     Public ReadOnly Property ChildContactID_TeacherArea As Guid?
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
                 Return Me.ChildContactID_ContactLK?.TeacherArea
@@ -737,7 +737,7 @@ Partial Public Class ContactAssociationViewModel
     <VSEditor("", "SchoolName", MaxLength:=100)>
     Public ReadOnly Property ChildContactID_SchoolName As String
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "(SchoolName Value)"
             Else
                 ' This is Nothing when no child contact is linked, which the visibility rule
@@ -794,7 +794,7 @@ Partial Public Class ContactAssociationViewModel
     <VSEditor("tblContact", "ContactName", MaxLength:=100)>
     Public ReadOnly Property ContactID_ContactName As String
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "(ContactName Value)"
             Else
                 ' This is Nothing when no contact is linked.
@@ -840,7 +840,7 @@ Partial Public Class ContactAssociationViewModel
     <VSEditor("tblContact", "Individual")>
     Public ReadOnly Property ContactID_Individual As Boolean
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return False
             Else
                 Return Me.ContactID_ContactLK?.Individual
@@ -885,7 +885,7 @@ Partial Public Class ContactAssociationViewModel
     <VSEditor("tblContact", "Title", MaxLength:=10)>
     Public ReadOnly Property ContactID_Title As String
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "(Title Value)"
             Else
                 Return Me.ContactID_ContactLK?.Title
@@ -930,7 +930,7 @@ Partial Public Class ContactAssociationViewModel
     <VSEditor("tblContact", "FirstName", MaxLength:=30)>
     Public ReadOnly Property ContactID_FirstName As String
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "(FirstName Value)"
             Else
                 Return Me.ContactID_ContactLK?.FirstName
@@ -974,7 +974,7 @@ Partial Public Class ContactAssociationViewModel
     <VSEditor("tblContact", "MiddleName", MaxLength:=30)>
     Public ReadOnly Property ContactID_MiddleName As String
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "(MiddleName Value)"
             Else
                 Return Me.ContactID_ContactLK?.MiddleName
@@ -1019,7 +1019,7 @@ Partial Public Class ContactAssociationViewModel
     <VSEditor("tblContact", "LastName", MaxLength:=30)>
     Public ReadOnly Property ContactID_LastName As String
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "(LastName Value)"
             Else
                 Return Me.ContactID_ContactLK?.LastName

@@ -56,7 +56,7 @@ Public Class Contact_SelectDashBoardSummaryByContact_SLAViewModelCollection
         Next
         ' Raised once, after every row is initialised.
         Me.RaisePropertyChanged("VmList")
-        RefreshCollectionList(Tortenix.Core.DataEnums.SetCurrentRecordEnum.First)
+        RefreshCollectionList(Tortenix.Xperios.Core.DataEnums.SetCurrentRecordEnum.First)
     End Function
 
 

@@ -523,11 +523,11 @@ Partial Public Class CustomerViewModel
 
         Select Case PropertyName
             Case "CustomerSuffix"
-                FormattedValue = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("WebSuffix_Label",
+                FormattedValue = XperiosLanguage.GetLanguageString("WebSuffix_Label",
                                                                                         "Web Address Suffix")
                 Return True
             Case "CustomerNoTxt"
-                FormattedValue = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("SMSTextID_Label",
+                FormattedValue = XperiosLanguage.GetLanguageString("SMSTextID_Label",
                                                                                         "SMS Text ID")
                 Return True
             Case "PaymentProviderServiceKey"
@@ -535,7 +535,7 @@ Partial Public Class CustomerViewModel
                 ' consulting the base class, so the caller uses its default label.
                 Select Case Me.PaymentProvider
                     Case XperiosEnums.PaymentProviderEnum.StripeCard
-                        FormattedValue = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("Stripe_PaymentProvider_Label",
+                        FormattedValue = XperiosLanguage.GetLanguageString("Stripe_PaymentProvider_Label",
                                                                                         "Publishable Key")
                         Return True
                     Case Else
@@ -544,7 +544,7 @@ Partial Public Class CustomerViewModel
             Case "PaymentProviderClientKey"
                 Select Case Me.PaymentProvider
                     Case XperiosEnums.PaymentProviderEnum.StripeCard
-                        FormattedValue = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("Stripe_PaymentProviderPassword_Label",
+                        FormattedValue = XperiosLanguage.GetLanguageString("Stripe_PaymentProviderPassword_Label",
                                                                                         "Secret Key")
                         Return True
                     Case Else
@@ -560,15 +560,15 @@ Partial Public Class CustomerViewModel
 
         Select Case PropertyName
             Case "CustomerSuffix"
-                Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("WebSuffix_ToolTip", "Enter Web Address Suffix")
+                Return XperiosLanguage.GetLanguageString("WebSuffix_ToolTip", "Enter Web Address Suffix")
             Case "CustomerNoTxt"
-                Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("SMSTextID_ToolTip", "Enter SMS Text ID")
+                Return XperiosLanguage.GetLanguageString("SMSTextID_ToolTip", "Enter SMS Text ID")
             Case "PaymentProviderServiceKey"
-                Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("Stripe_PaymentProviderServiceKey_ToolTip",
+                Return XperiosLanguage.GetLanguageString("Stripe_PaymentProviderServiceKey_ToolTip",
                 "Paste in your Stripe Secret Key from your Stripe Dashboard")
 
             Case "PaymentProviderClientKey"
-                Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("Stripe_PaymentProviderClientKey_ToolTip",
+                Return XperiosLanguage.GetLanguageString("Stripe_PaymentProviderClientKey_ToolTip",
                 "Paste in your Stripe Publishable Key from your Stripe Dashboard")
         End Select
 

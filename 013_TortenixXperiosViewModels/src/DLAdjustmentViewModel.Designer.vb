@@ -63,7 +63,7 @@ Partial Public Class DLAdjustmentViewModel
 
     Public ReadOnly Property Bursary1_DisplayName As String
         Get
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
                 Return "(DisplayName)"
             Else
                 Return Me.Bursary1_BursaryLK?.DisplayName
@@ -79,7 +79,7 @@ Partial Public Class DLAdjustmentViewModel
     <VSEditor("tblBursary", "Archive")>
     Public ReadOnly Property Bursary1_Archive As Boolean
         Get
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
                 Return False
             Else
                 Return Me.Bursary1_BursaryLK?.Archive
@@ -149,7 +149,7 @@ Partial Public Class DLAdjustmentViewModel
 
     Public ReadOnly Property Bursary2_DisplayName As String
         Get
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
                 Return "(DisplayName)"
             Else
                 Return Me.Bursary2_BursaryLK?.DisplayName
@@ -184,7 +184,7 @@ Partial Public Class DLAdjustmentViewModel
     <VSEditor("tblBursary", "Archive")>
     Public ReadOnly Property Bursary2_Archive As Boolean
         Get
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
                 Return False
             Else
                 Return Me.Bursary2_BursaryLK?.Archive
@@ -282,7 +282,7 @@ Partial Public Class DLAdjustmentViewModel
 
     Public ReadOnly Property CreditReason_DisplayName As String
         Get
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
                 Return "(DisplayName)"
             Else
                 Return Me.CreditReason_CreditReasonLK?.DisplayName
@@ -294,7 +294,7 @@ Partial Public Class DLAdjustmentViewModel
     <VSEditor("tblCreditReason", "CreditReasonDsc", MaxLength:=100)>
     Public ReadOnly Property CreditReason_CreditReasonDsc As String
         Get
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
                 Return "(CreditReasonDsc Value)"
             Else
                 Return Me.CreditReason_CreditReasonLK?.CreditReasonDsc
@@ -337,7 +337,7 @@ Partial Public Class DLAdjustmentViewModel
     <VSEditor("tblCreditReason", "Archive")>
     Public ReadOnly Property CreditReason_Archive As Boolean
         Get
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
                 Return False
             Else
                 Return Me.CreditReason_CreditReasonLK?.Archive
@@ -410,7 +410,7 @@ Partial Public Class DLAdjustmentViewModel
 
     Public ReadOnly Property Debtor_DisplayName As String
         Get
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
                 Return "(DisplayName)"
             Else
                 Return Me.Debtor_DebtorLK?.DisplayName
@@ -422,7 +422,7 @@ Partial Public Class DLAdjustmentViewModel
     <VSEditor("tblDebtor", "AccountNo", MaxLength:=30)>
     Public ReadOnly Property Debtor_AccountNo As String
         Get
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
                 Return "(AccountNo Value)"
             Else
                 Return Me.Debtor_DebtorLK?.AccountNo
@@ -465,7 +465,7 @@ Partial Public Class DLAdjustmentViewModel
     <VSEditor("tblDebtor", "DebtorStatus", MaxLength:=1)>
     Public ReadOnly Property Debtor_DebtorStatus As String
         Get
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
                 Return "C"
             Else
                 Return Me.Debtor_DebtorLK?.DebtorStatus
@@ -581,7 +581,7 @@ Partial Public Class DLAdjustmentViewModel
     <VSEditor("tblDebtor", "DebtAllowanceDate")>
     Public ReadOnly Property Debtor_DebtAllowanceDate As Date?
         Get
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
                 Return CDate("01-Jan-2000")
             Else
                 Return Me.Debtor_DebtorLK?.DebtAllowanceDate

@@ -182,12 +182,12 @@ Public Class DLAdjustment_GenerateCreditsFromMissingLessonsViewModel : Inherits 
             ' ShowIfHasValue hides an empty field only in View mode; other modes always show
             ' it so it can be filled in. Unknown settings hide it.
             Select Case Me.UserCodeCheckVisibility("ContactActivity")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysHide
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysHide
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysShow
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysShow
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.ShowIfHasValue
-                    If Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.ShowIfHasValue
+                    If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
                         If Me.ContactActivity Is Nothing Then
                             Return False
                         Else
@@ -259,12 +259,12 @@ Public Class DLAdjustment_GenerateCreditsFromMissingLessonsViewModel : Inherits 
     Public ReadOnly Property ErrorMessage_Visible As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("ErrorMessage")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysHide
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysHide
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysShow
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysShow
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.ShowIfHasValue
-                    If Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.ShowIfHasValue
+                    If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
                         ' Nothing compares equal to "" here, so a missing message and an empty
                         ' one are both treated as no value.
                         If Me.ErrorMessage = "" Then
@@ -350,12 +350,12 @@ Public Class DLAdjustment_GenerateCreditsFromMissingLessonsViewModel : Inherits 
     Public ReadOnly Property ErrorNumber_Visible As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("ErrorNumber")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysHide
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysHide
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysShow
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysShow
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.ShowIfHasValue
-                    If Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.ShowIfHasValue
+                    If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
                         ' Only zero hides the field: with a null ErrorNumber the comparison
                         ' yields Nothing, which If treats as False, so a null number is shown.
                         If Me.ErrorNumber = 0 Then

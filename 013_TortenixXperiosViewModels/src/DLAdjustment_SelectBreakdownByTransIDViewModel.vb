@@ -124,12 +124,12 @@ Public Class DLAdjustment_SelectBreakdownByTransIDViewModel
             ' other view mode it is shown. Any other result falls through to the final Return
             ' False. All fields in this row follow this rule, except where noted.
             Select Case UserCodeCheckVisibility("AcademicYearDsc")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                         ' In VB, comparing Nothing with "" gives True. A missing value, whether
                         ' from no model or a null column, therefore hides the field in Browse mode
                         ' just as an empty string does.
@@ -210,12 +210,12 @@ Public Class DLAdjustment_SelectBreakdownByTransIDViewModel
     Public ReadOnly Property AcademicYearTermDsc_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility("AcademicYearTermDsc")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                         ' Empty or Nothing text hides the term in Browse mode only.
                         If AcademicYearTermDsc = "" Then
                             Return False
@@ -309,12 +309,12 @@ Public Class DLAdjustment_SelectBreakdownByTransIDViewModel
     Public ReadOnly Property Cost_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility("Cost")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                         ' Only exactly 0 hides the amount. Negative values are shown.
                         If Cost = 0 Then
                             Return False
@@ -385,14 +385,14 @@ Public Class DLAdjustment_SelectBreakdownByTransIDViewModel
     Public ReadOnly Property Debtor_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility("Debtor")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
                     ' Debtor has no emptiness test. With Default it is shown in every view mode,
                     ' whatever its value.
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                     End If
                     Return True
             End Select
@@ -468,12 +468,12 @@ Public Class DLAdjustment_SelectBreakdownByTransIDViewModel
     Public ReadOnly Property Discount_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility("Discount")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                         ' A discount of exactly 0 hides the field in Browse mode. Negative values
                         ' are shown.
                         If Discount = 0 Then
@@ -554,12 +554,12 @@ Public Class DLAdjustment_SelectBreakdownByTransIDViewModel
     Public ReadOnly Property DiscountCodeAmt_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility("DiscountCodeAmt")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                         ' A discount code amount of exactly 0 hides the field in Browse mode.
                         ' Negative values are shown.
                         If DiscountCodeAmt = 0 Then
@@ -639,12 +639,12 @@ Public Class DLAdjustment_SelectBreakdownByTransIDViewModel
     Public ReadOnly Property DiscountCodeDsc_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility("DiscountCodeDsc")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                         ' Empty or Nothing text hides the discount code in Browse mode.
                         If DiscountCodeDsc = "" Then
                             Return False
@@ -717,12 +717,12 @@ Public Class DLAdjustment_SelectBreakdownByTransIDViewModel
     Public ReadOnly Property DiscountDsc_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility("DiscountDsc")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                         If DiscountDsc = "" Then
                             Return False
                         End If
@@ -801,12 +801,12 @@ Public Class DLAdjustment_SelectBreakdownByTransIDViewModel
     Public ReadOnly Property GoodsValue_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility("GoodsValue")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                         ' A goods value of exactly 0 hides the field in Browse mode. Negative
                         ' values are shown.
                         If GoodsValue = 0 Then
@@ -887,12 +887,12 @@ Public Class DLAdjustment_SelectBreakdownByTransIDViewModel
     Public ReadOnly Property MultiDiscount_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility("MultiDiscount")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                         ' A multi discount of exactly 0 hides the field in Browse mode. Negative
                         ' values are shown.
                         If MultiDiscount = 0 Then
@@ -969,12 +969,12 @@ Public Class DLAdjustment_SelectBreakdownByTransIDViewModel
     Public ReadOnly Property Narrative_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility("Narrative")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                         If Narrative = "" Then
                             Return False
                         End If
@@ -1042,14 +1042,14 @@ Public Class DLAdjustment_SelectBreakdownByTransIDViewModel
     Public ReadOnly Property ParentInvoiceID_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility("ParentInvoiceID")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
                     ' ParentInvoiceID has no emptiness test. With Default it is shown in every
                     ' view mode, whatever its value.
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                     End If
                     Return True
             End Select
@@ -1127,12 +1127,12 @@ Public Class DLAdjustment_SelectBreakdownByTransIDViewModel
     Public ReadOnly Property PupilFirstName_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility("PupilFirstName")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                         If PupilFirstName = "" Then
                             Return False
                         End If
@@ -1208,12 +1208,12 @@ Public Class DLAdjustment_SelectBreakdownByTransIDViewModel
     Public ReadOnly Property PupilLastName_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility("PupilLastName")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                         If PupilLastName = "" Then
                             Return False
                         End If
@@ -1295,12 +1295,12 @@ Public Class DLAdjustment_SelectBreakdownByTransIDViewModel
     Public ReadOnly Property RemissionAmt_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility("RemissionAmt")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                         ' A remission of exactly 0 hides the field in Browse mode. Negative values
                         ' are shown.
                         If RemissionAmt = 0 Then
@@ -1375,12 +1375,12 @@ Public Class DLAdjustment_SelectBreakdownByTransIDViewModel
     Public ReadOnly Property RemissionDsc_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility("RemissionDsc")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                         If RemissionDsc = "" Then
                             Return False
                         End If
@@ -1459,12 +1459,12 @@ Public Class DLAdjustment_SelectBreakdownByTransIDViewModel
     Public ReadOnly Property SiblingDiscount_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility("SiblingDiscount")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                         ' A sibling discount of exactly 0 hides the field in Browse mode. Negative
                         ' values are shown.
                         If SiblingDiscount = 0 Then
@@ -1548,12 +1548,12 @@ Public Class DLAdjustment_SelectBreakdownByTransIDViewModel
     Public ReadOnly Property SubsidyAmt_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility("SubsidyAmt")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                         ' A subsidy of exactly 0 hides the field in Browse mode. Negative values
                         ' are shown.
                         If SubsidyAmt = 0 Then
@@ -1628,12 +1628,12 @@ Public Class DLAdjustment_SelectBreakdownByTransIDViewModel
     Public ReadOnly Property SubsidyDsc_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility("SubsidyDsc")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                         If SubsidyDsc = "" Then
                             Return False
                         End If
@@ -1722,12 +1722,12 @@ Public Class DLAdjustment_SelectBreakdownByTransIDViewModel
     Public ReadOnly Property TransDate_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility("TransDate")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                         ' Comparing a Date with Nothing tests for the Date default,
                         ' DateTime.MinValue. The getter also returns that value when there is no
                         ' model, so such a row hides its date in Browse mode.
@@ -1798,14 +1798,14 @@ Public Class DLAdjustment_SelectBreakdownByTransIDViewModel
     Public ReadOnly Property TransID_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility("TransID")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
                     ' TransID has no emptiness test. With Default it is shown in every view mode,
                     ' whatever its value.
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                     End If
                     Return True
             End Select
@@ -1874,12 +1874,12 @@ Public Class DLAdjustment_SelectBreakdownByTransIDViewModel
     Public ReadOnly Property TransNo_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility("TransNo")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                         ' For an Integer, Nothing is 0, so a TransNo of 0 is hidden in Browse
                         ' mode.
                         If TransNo = Nothing Then
@@ -1951,12 +1951,12 @@ Public Class DLAdjustment_SelectBreakdownByTransIDViewModel
     Public ReadOnly Property TransType_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility("TransType")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                         ' For an Integer, Nothing is 0, so a TransType of 0 is hidden in Browse
                         ' mode.
                         If TransType = Nothing Then
@@ -2031,12 +2031,12 @@ Public Class DLAdjustment_SelectBreakdownByTransIDViewModel
     Public ReadOnly Property VATCodeDsc_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility("VATCodeDsc")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                         If VATCodeDsc = "" Then
                             Return False
                         End If
@@ -2126,12 +2126,12 @@ Public Class DLAdjustment_SelectBreakdownByTransIDViewModel
     Public ReadOnly Property VATRate_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility("VATRate")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                         ' For a Single, Nothing is 0, so a zero rate is hidden in Browse mode.
                         If VATRate = Nothing Then
                             Return False
@@ -2213,12 +2213,12 @@ Public Class DLAdjustment_SelectBreakdownByTransIDViewModel
     Public ReadOnly Property VATValue_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility("VATValue")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                         ' A VAT value of exactly 0 hides the field in Browse mode. Negative values
                         ' are shown.
                         If VATValue = 0 Then

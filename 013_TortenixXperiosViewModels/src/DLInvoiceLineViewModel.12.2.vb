@@ -51,11 +51,11 @@ Partial Public Class DLInvoiceLineViewModel
             ' wins. Only Default falls through to the view-mode rule. Any other result hides the
             ' field, so a new enum member is hidden until handled here.
             Select Case UserCodeCheckVisibility("PupilID_YoungCarer")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     result = True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Invisible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Invisible
                     result = False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
                     ' A flag has no empty state, so under Default it is shown in every view mode,
                     ' including View.
                     Select Case ViewMode
@@ -96,13 +96,13 @@ Partial Public Class DLInvoiceLineViewModel
         Get
             Dim result As Boolean
             Select Case UserCodeCheckVisibility("PupilID_Contact1ID")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     result = True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Invisible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Invisible
                     result = False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
                     Select Case ViewMode
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
                             ' In View mode a contact reference with no value is hidden. In every
                             ' other mode the field is shown even when empty.
                             If Not PupilID_Contact1ID.HasValue Then result = False Else result = True
@@ -141,13 +141,13 @@ Partial Public Class DLInvoiceLineViewModel
         Get
             Dim result As Boolean
             Select Case UserCodeCheckVisibility("PupilID_Contact2ID")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     result = True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Invisible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Invisible
                     result = False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
                     Select Case ViewMode
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
                             ' Same View-mode rule as contact 1: hidden when there is no second
                             ' contact.
                             If Not PupilID_Contact2ID.HasValue Then result = False Else result = True
@@ -186,13 +186,13 @@ Partial Public Class DLInvoiceLineViewModel
         Get
             Dim result As Boolean
             Select Case UserCodeCheckVisibility("PupilID_Contact1RelationshipType")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     result = True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Invisible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Invisible
                     result = False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
                     Select Case ViewMode
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
                             ' Hidden in View mode when contact 1 has no relationship type, even if
                             ' contact 1 itself is set.
                             If Not PupilID_Contact1RelationshipType.HasValue Then result = False Else result = True
@@ -231,13 +231,13 @@ Partial Public Class DLInvoiceLineViewModel
         Get
             Dim result As Boolean
             Select Case UserCodeCheckVisibility("PupilID_Contact2RelationshipType")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     result = True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Invisible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Invisible
                     result = False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
                     Select Case ViewMode
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
                             ' Hidden in View mode when contact 2 has no relationship type,
                             ' independently of Contact2ID.
                             If Not PupilID_Contact2RelationshipType.HasValue Then result = False Else result = True
@@ -278,13 +278,13 @@ Partial Public Class DLInvoiceLineViewModel
         Get
             Dim result As Boolean
             Select Case UserCodeCheckVisibility("PupilID_EducationEstablishment")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     result = True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Invisible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Invisible
                     result = False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
                     Select Case ViewMode
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
                             ' In VB a Nothing string compares equal to "", so in View mode this
                             ' hides the field both when the establishment is blank and when no
                             ' pupil is linked.
@@ -342,13 +342,13 @@ Partial Public Class DLInvoiceLineViewModel
         Get
             Dim result As Boolean
             Select Case UserCodeCheckVisibility("PupilID_ContactShareInfoQuestionDate")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     result = True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Invisible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Invisible
                     result = False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
                     Select Case ViewMode
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
                             ' In View mode the date is hidden when absent. The two share-info
                             ' flags below stay visible regardless of this date.
                             If Not PupilID_ContactShareInfoQuestionDate.HasValue Then result = False Else result = True
@@ -389,11 +389,11 @@ Partial Public Class DLInvoiceLineViewModel
         Get
             Dim result As Boolean
             Select Case UserCodeCheckVisibility("PupilID_Contact1ShareInfoAllowed")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     result = True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Invisible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Invisible
                     result = False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
                     Select Case ViewMode
                         ' Shown in every view mode under Default. Because a missing pupil reads as
                         ' False, an empty record still shows this as not allowed.
@@ -433,11 +433,11 @@ Partial Public Class DLInvoiceLineViewModel
         Get
             Dim result As Boolean
             Select Case UserCodeCheckVisibility("PupilID_Contact2ShareInfoAllowed")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     result = True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Invisible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Invisible
                     result = False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
                     Select Case ViewMode
                         ' Always shown under Default, like the contact 1 flag.
                         Case Else
@@ -479,13 +479,13 @@ Partial Public Class DLInvoiceLineViewModel
         Get
             Dim result As Boolean
             Select Case UserCodeCheckVisibility("PupilID_NationalityCode")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     result = True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Invisible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Invisible
                     result = False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
                     Select Case ViewMode
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
                             ' Nothing compares equal to "", so a missing pupil and a blank code
                             ' both hide the field in View mode.
                             If PupilID_NationalityCode = "" Then result = False Else result = True
@@ -524,13 +524,13 @@ Partial Public Class DLInvoiceLineViewModel
         Get
             Dim result As Boolean
             Select Case UserCodeCheckVisibility("PupilID_EthnicGroup")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     result = True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Invisible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Invisible
                     result = False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
                     Select Case ViewMode
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
                             ' In View mode the field is hidden when no ethnic group reference is
                             ' set.
                             If Not PupilID_EthnicGroup.HasValue Then result = False Else result = True
@@ -584,13 +584,13 @@ Partial Public Class DLInvoiceLineViewModel
         Get
             Dim result As Boolean
             Select Case UserCodeCheckVisibility("PupilID_DOB")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     result = True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Invisible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Invisible
                     result = False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
                     Select Case ViewMode
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
                             ' In View mode the field is hidden when no birth date is recorded.
                             If Not PupilID_DOB.HasValue Then result = False Else result = True
                         Case Else
@@ -628,13 +628,13 @@ Partial Public Class DLInvoiceLineViewModel
         Get
             Dim result As Boolean
             Select Case UserCodeCheckVisibility("PupilID_Gender")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     result = True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Invisible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Invisible
                     result = False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
                     Select Case ViewMode
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
                             ' In View mode the field is hidden when no gender reference is set.
                             If Not PupilID_Gender.HasValue Then result = False Else result = True
                         Case Else
@@ -676,13 +676,13 @@ Partial Public Class DLInvoiceLineViewModel
         Get
             Dim result As Boolean
             Select Case UserCodeCheckVisibility("PupilID_FirstName")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     result = True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Invisible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Invisible
                     result = False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
                     Select Case ViewMode
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
                             ' Empty or missing first names are hidden in View mode, since Nothing
                             ' equals "" here.
                             If PupilID_FirstName = "" Then result = False Else result = True
@@ -721,13 +721,13 @@ Partial Public Class DLInvoiceLineViewModel
         Get
             Dim result As Boolean
             Select Case UserCodeCheckVisibility("PupilID_AddressLine1")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     result = True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Invisible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Invisible
                     result = False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
                     Select Case ViewMode
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
                             If PupilID_AddressLine1 = "" Then result = False Else result = True
                         Case Else
                             result = True
@@ -764,13 +764,13 @@ Partial Public Class DLInvoiceLineViewModel
         Get
             Dim result As Boolean
             Select Case UserCodeCheckVisibility("PupilID_AddressLine2")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     result = True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Invisible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Invisible
                     result = False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
                     Select Case ViewMode
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
                             If PupilID_AddressLine2 = "" Then result = False Else result = True
                         Case Else
                             result = True
@@ -807,13 +807,13 @@ Partial Public Class DLInvoiceLineViewModel
         Get
             Dim result As Boolean
             Select Case UserCodeCheckVisibility("PupilID_Town")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     result = True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Invisible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Invisible
                     result = False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Default
                     Select Case ViewMode
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
                             ' A blank or missing town is hidden in View mode, independently of the
                             ' address lines.
                             If PupilID_Town = "" Then result = False Else result = True

@@ -18,7 +18,7 @@ Public Class DLInvoice_SelectDashboardDisplayByDebtorViewModel
     Public Sub New(ByVal ParentCollection As DLInvoice_SelectDashboardDisplayByDebtorViewModelCollection, ByVal Attach As Boolean)
         MyBase.New()
 
-        If Not Core.ViewModels.Bootstrapper.IsDesignMode Then
+        If Not Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
             ' In design mode no parent is stored, so ParentCollection,
             ' ParentUpdateableViewModel and ParentContainerViewModel all return Nothing there.
             Me.ParentListCollection = ParentCollection
@@ -78,7 +78,7 @@ Public Class DLInvoice_SelectDashboardDisplayByDebtorViewModel
         Get
             ' Design-mode getters return fixed sample values so a designer can render the row
             ' without a model.
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
             ' With no model, Nothing converts to the type's default value, so numbers read 0
             ' and TransDate reads #1/1/0001#.
             If Me.ItemModel Is Nothing Then Return Nothing
@@ -128,16 +128,16 @@ Public Class DLInvoice_SelectDashboardDisplayByDebtorViewModel
         Get
             ' Any visibility result not listed below hides the field.
             Select Case Me.UserCodeCheckVisibility("AcademicYear")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Norm_No
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Norm_No
                     Return False
 
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Norm_Yes
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Norm_Yes
                     Return True
 
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Show_Always_In_Display_Mode
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Show_Always_In_Display_Mode
                     ' In this case AcademicYear is shown in every view mode, whatever its
                     ' value.
-                    Return If(Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display, True, True)
+                    Return If(Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display, True, True)
 
                 Case Else
                     Return False
@@ -161,7 +161,7 @@ Public Class DLInvoice_SelectDashboardDisplayByDebtorViewModel
     <VSEditor("tblAcademicYear", "AcademicYearDsc", MaxLength:=50)>
     Public Property AcademicYearDsc() As String
         Get
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then Return "(AcademicYearDsc Value)"
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return "(AcademicYearDsc Value)"
             If Me.ItemModel Is Nothing Then Return Nothing
             Return Me.ItemModel.AcademicYearDsc
         End Get
@@ -202,14 +202,14 @@ Public Class DLInvoice_SelectDashboardDisplayByDebtorViewModel
     Public ReadOnly Property AcademicYearDsc_Visible() As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("AcademicYearDsc")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Norm_No
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Norm_No
                     Return False
 
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Norm_Yes
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Norm_Yes
                     Return True
 
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Show_Always_In_Display_Mode
-                    If Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Show_Always_In_Display_Mode
+                    If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display Then
                         ' In Visual Basic a Nothing string compares equal to "". In Display
                         ' mode the field is therefore hidden when the description is either
                         ' empty or Nothing; every other mode shows it.
@@ -238,7 +238,7 @@ Public Class DLInvoice_SelectDashboardDisplayByDebtorViewModel
     <VSEditor("tblAcademicYearTerm", "AcademicYearTermDsc", MaxLength:=50)>
     Public Property AcademicYearTermDsc() As String
         Get
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then Return "(AcademicYearTermDsc Value)"
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return "(AcademicYearTermDsc Value)"
             If Me.ItemModel Is Nothing Then Return Nothing
             Return Me.ItemModel.AcademicYearTermDsc
         End Get
@@ -278,14 +278,14 @@ Public Class DLInvoice_SelectDashboardDisplayByDebtorViewModel
     Public ReadOnly Property AcademicYearTermDsc_Visible() As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("AcademicYearTermDsc")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Norm_No
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Norm_No
                     Return False
 
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Norm_Yes
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Norm_Yes
                     Return True
 
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Show_Always_In_Display_Mode
-                    If Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Show_Always_In_Display_Mode
+                    If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display Then
                         Return CBool(IIf(Me.AcademicYearTermDsc = "", False, True))
                     Else
                         Return True
@@ -311,7 +311,7 @@ Public Class DLInvoice_SelectDashboardDisplayByDebtorViewModel
     <VSEditor("tblDLInvoice", "Debtor")>
     Public Property Debtor() As System.Guid
         Get
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
             If Me.ItemModel Is Nothing Then Return Nothing
             Return Me.ItemModel.Debtor
         End Get
@@ -347,14 +347,14 @@ Public Class DLInvoice_SelectDashboardDisplayByDebtorViewModel
     Public ReadOnly Property Debtor_Visible() As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("Debtor")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Norm_No
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Norm_No
                     Return False
 
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Norm_Yes
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Norm_Yes
                     Return True
 
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Show_Always_In_Display_Mode
-                    Return If(Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display, True, True)
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Show_Always_In_Display_Mode
+                    Return If(Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display, True, True)
 
                 Case Else
                     Return False
@@ -376,7 +376,7 @@ Public Class DLInvoice_SelectDashboardDisplayByDebtorViewModel
     <VSEditor("tblDLInvoice", "InvoiceType")>
     Public Property InvoiceType() As System.Byte
         Get
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then Return CByte(1)
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return CByte(1)
             If Me.ItemModel Is Nothing Then Return Nothing
             Return Me.ItemModel.InvoiceType
         End Get
@@ -412,14 +412,14 @@ Public Class DLInvoice_SelectDashboardDisplayByDebtorViewModel
     Public ReadOnly Property InvoiceType_Visible() As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("InvoiceType")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Norm_No
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Norm_No
                     Return False
 
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Norm_Yes
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Norm_Yes
                     Return True
 
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Show_Always_In_Display_Mode
-                    Return If(Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display, True, True)
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Show_Always_In_Display_Mode
+                    Return If(Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display, True, True)
 
                 Case Else
                     Return False
@@ -455,7 +455,7 @@ Public Class DLInvoice_SelectDashboardDisplayByDebtorViewModel
     <VSEditor("tblDLInvoice", "PaidValue")>
     Public Property PaidValue() As System.Decimal
         Get
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then Return New Decimal(1)
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return New Decimal(1)
             If Me.ItemModel Is Nothing Then Return Nothing
             Return Me.ItemModel.PaidValue
         End Get
@@ -493,14 +493,14 @@ Public Class DLInvoice_SelectDashboardDisplayByDebtorViewModel
     Public ReadOnly Property PaidValue_Visible() As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("PaidValue")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Norm_No
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Norm_No
                     Return False
 
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Norm_Yes
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Norm_Yes
                     Return True
 
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Show_Always_In_Display_Mode
-                    If Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Show_Always_In_Display_Mode
+                    If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display Then
                         ' In Display mode a PaidValue of exactly 0 hides the field.
                         Return CBool(IIf(Me.PaidValue = 0, False, True))
                     Else
@@ -527,7 +527,7 @@ Public Class DLInvoice_SelectDashboardDisplayByDebtorViewModel
     <VSEditor("tblDLInvoice", "PaymentSchedule")>
     Public Property PaymentSchedule() As System.Nullable(Of System.Guid)
         Get
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then Return CType(System.Guid.Parse("00000000-0000-0000-0000-000000000000"), Guid?)
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return CType(System.Guid.Parse("00000000-0000-0000-0000-000000000000"), Guid?)
             If Me.ItemModel IsNot Nothing Then
                 ' Returns the model's nullable value as it is: Nothing when no schedule is
                 ' set, and Nothing when there is no model.
@@ -592,14 +592,14 @@ Public Class DLInvoice_SelectDashboardDisplayByDebtorViewModel
     Public ReadOnly Property PaymentSchedule_Visible() As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("PaymentSchedule")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Norm_No
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Norm_No
                     Return False
 
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Norm_Yes
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Norm_Yes
                     Return True
 
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Show_Always_In_Display_Mode
-                    If Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Show_Always_In_Display_Mode
+                    If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display Then
                         ' In Display mode the field is hidden when no payment schedule is set.
                         Return CBool(IIf(Me.PaymentSchedule.HasValue() = False, False, True))
                     Else
@@ -626,7 +626,7 @@ Public Class DLInvoice_SelectDashboardDisplayByDebtorViewModel
     <VSEditor("tblDLInvoice", "Status", MaxLength:=1)>
     Public Property Status() As String
         Get
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then Return "(Status Value)"
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return "(Status Value)"
             If Me.ItemModel Is Nothing Then Return Nothing
             Return Me.ItemModel.Status
         End Get
@@ -663,14 +663,14 @@ Public Class DLInvoice_SelectDashboardDisplayByDebtorViewModel
     Public ReadOnly Property Status_Visible() As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("Status")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Norm_No
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Norm_No
                     Return False
 
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Norm_Yes
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Norm_Yes
                     Return True
 
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Show_Always_In_Display_Mode
-                    If Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Show_Always_In_Display_Mode
+                    If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display Then
                         ' In Display mode an empty or Nothing status hides the field.
                         Return CBool(IIf(Me.Status = "", False, True))
                     Else
@@ -715,7 +715,7 @@ Public Class DLInvoice_SelectDashboardDisplayByDebtorViewModel
     <VSEditor("tblDLInvoice", "TransDate")>
     Public Property TransDate() As System.DateTime
         Get
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then Return CType("01-Jan-2000", DateTime)
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return CType("01-Jan-2000", DateTime)
             If Me.ItemModel Is Nothing Then Return Nothing
             Return Me.ItemModel.TransDate
         End Get
@@ -753,14 +753,14 @@ Public Class DLInvoice_SelectDashboardDisplayByDebtorViewModel
     Public ReadOnly Property TransDate_Visible() As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("TransDate")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Norm_No
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Norm_No
                     Return False
 
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Norm_Yes
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Norm_Yes
                     Return True
 
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Show_Always_In_Display_Mode
-                    If Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Show_Always_In_Display_Mode
+                    If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display Then
                         ' #1/1/0001# is DateTime.MinValue, which is also what the getter
                         ' returns when there is no model. In Display mode, an unset date and a
                         ' missing model both hide the field.
@@ -789,7 +789,7 @@ Public Class DLInvoice_SelectDashboardDisplayByDebtorViewModel
     <VSEditor("tblDLInvoice", "TransID")>
     Public Property TransID() As System.Guid
         Get
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
             If Me.ItemModel Is Nothing Then Return Nothing
             Return Me.ItemModel.TransID
         End Get
@@ -825,14 +825,14 @@ Public Class DLInvoice_SelectDashboardDisplayByDebtorViewModel
     Public ReadOnly Property TransID_Visible() As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("TransID")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Norm_No
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Norm_No
                     Return False
 
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Norm_Yes
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Norm_Yes
                     Return True
 
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Show_Always_In_Display_Mode
-                    Return If(Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display, True, True)
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Show_Always_In_Display_Mode
+                    Return If(Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display, True, True)
 
                 Case Else
                     Return False
@@ -854,7 +854,7 @@ Public Class DLInvoice_SelectDashboardDisplayByDebtorViewModel
     <VSEditor("tblDLInvoice", "TransNo")>
     Public Property TransNo() As System.Int32
         Get
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then Return 1
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return 1
             If Me.ItemModel Is Nothing Then Return Nothing
             Return Me.ItemModel.TransNo
         End Get
@@ -890,14 +890,14 @@ Public Class DLInvoice_SelectDashboardDisplayByDebtorViewModel
     Public ReadOnly Property TransNo_Visible() As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("TransNo")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Norm_No
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Norm_No
                     Return False
 
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Norm_Yes
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Norm_Yes
                     Return True
 
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Show_Always_In_Display_Mode
-                    If Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Show_Always_In_Display_Mode
+                    If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display Then
                         ' In Display mode a TransNo of 0 hides the field. Without a model
                         ' TransNo also reads 0, so a missing model hides it too.
                         Return CBool(IIf(Me.TransNo = 0, False, True))
@@ -939,7 +939,7 @@ Public Class DLInvoice_SelectDashboardDisplayByDebtorViewModel
     <VSEditor("tblDLInvoice", "TransValue")>
     Public Property TransValue() As System.Decimal
         Get
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then Return New Decimal(1)
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return New Decimal(1)
             If Me.ItemModel Is Nothing Then Return Nothing
             Return Me.ItemModel.TransValue
         End Get
@@ -977,14 +977,14 @@ Public Class DLInvoice_SelectDashboardDisplayByDebtorViewModel
     Public ReadOnly Property TransValue_Visible() As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("TransValue")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Norm_No
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Norm_No
                     Return False
 
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Norm_Yes
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Norm_Yes
                     Return True
 
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Show_Always_In_Display_Mode
-                    If Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.PC_Show_Always_In_Display_Mode
+                    If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display Then
                         ' In Display mode a TransValue of 0 hides the field, and so does a
                         ' missing model, since the getter then returns 0.
                         Return CBool(IIf(Me.TransValue = 0, False, True))

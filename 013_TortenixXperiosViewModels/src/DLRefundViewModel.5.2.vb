@@ -70,7 +70,7 @@ Partial Public Class DLRefundViewModel
 
             ' In design mode a placeholder is returned without touching Debtor_DebtorLK, so the
             ' designer shows text even when no debtor is loaded.
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
                 Return "(Email Value)"
             End If
 
@@ -129,7 +129,7 @@ Partial Public Class DLRefundViewModel
     Public ReadOnly Property Debtor_FinanceEmail As String
         Get
 
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
                 Return "(FinanceEmail Value)"
             End If
 
@@ -186,7 +186,7 @@ Partial Public Class DLRefundViewModel
     Public ReadOnly Property Debtor_Mobile1 As String
         Get
 
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
                 Return "(Mobile1 Value)"
             End If
 
@@ -241,7 +241,7 @@ Partial Public Class DLRefundViewModel
     Public ReadOnly Property Debtor_LandLine1 As String
         Get
 
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
                 Return "(LandLine1 Value)"
             End If
 
@@ -296,7 +296,7 @@ Partial Public Class DLRefundViewModel
     Public ReadOnly Property Debtor_ZendevioContactID As Guid?
         Get
 
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             End If
 
@@ -354,7 +354,7 @@ Partial Public Class DLRefundViewModel
     Public ReadOnly Property Debtor_BlockAllCommunication As Boolean
         Get
 
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
                 Return False
             End If
 
@@ -413,7 +413,7 @@ Partial Public Class DLRefundViewModel
     Public ReadOnly Property Debtor_Archive As Boolean
         Get
 
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
                 Return False
             End If
 
@@ -592,7 +592,7 @@ Partial Public Class DLRefundViewModel
     Public ReadOnly Property AuthorisedBy_DisplayName As String
         Get
 
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
                 Return "(DisplayName)"
             End If
 
@@ -611,7 +611,7 @@ Partial Public Class DLRefundViewModel
     Public ReadOnly Property AuthorisedBy_EmailSignature As String
         Get
 
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
                 Return "(EmailSignature Value)"
             End If
 
@@ -670,7 +670,7 @@ Partial Public Class DLRefundViewModel
     Public ReadOnly Property AuthorisedBy_LicenceAllocated As Boolean
         Get
 
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
                 Return False
             End If
 
@@ -725,7 +725,7 @@ Partial Public Class DLRefundViewModel
     Public ReadOnly Property AuthorisedBy_Theme As String
         Get
 
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
                 Return "(Theme Value)"
             End If
 
@@ -783,7 +783,7 @@ Partial Public Class DLRefundViewModel
     Public ReadOnly Property AuthorisedBy_WorkEmail As String
         Get
 
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
                 Return "(WorkEmail Value)"
             End If
 
@@ -842,7 +842,7 @@ Partial Public Class DLRefundViewModel
     Public ReadOnly Property AuthorisedBy_Email As String
         Get
 
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
                 Return "(Email Value)"
             End If
 
@@ -897,7 +897,7 @@ Partial Public Class DLRefundViewModel
     Public ReadOnly Property AuthorisedBy_Title As String
         Get
 
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
                 Return "(Title Value)"
             End If
 
@@ -952,7 +952,7 @@ Partial Public Class DLRefundViewModel
     Public ReadOnly Property AuthorisedBy_FirstName As String
         Get
 
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
                 Return "(FirstName Value)"
             End If
 
@@ -1007,7 +1007,7 @@ Partial Public Class DLRefundViewModel
     Public ReadOnly Property AuthorisedBy_LastName As String
         Get
 
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
                 Return "(LastName Value)"
             End If
 
@@ -1062,7 +1062,7 @@ Partial Public Class DLRefundViewModel
     Public ReadOnly Property AuthorisedBy_Mobile1 As String
         Get
 
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
                 Return "(Mobile1 Value)"
             End If
 

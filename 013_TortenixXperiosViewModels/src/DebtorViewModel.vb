@@ -55,7 +55,7 @@ Partial Public Class DebtorViewModel
         Get
             ' The designer gets a fixed placeholder so bound controls show sample text without
             ' a loaded record.
-            If Core.Bootstrapper.IsDesignMode Then Return "(AccountNo Value)"
+            If Bootstrapper.IsDesignMode Then Return "(AccountNo Value)"
             If ItemModel IsNot Nothing Then
                 Return ItemModel.AccountNo
             End If
@@ -150,7 +150,7 @@ Partial Public Class DebtorViewModel
     <VSEditor("tblDebtor", "DDAccountName", MaxLength:=60)>
     Public Property DDAccountName As String
         Get
-            If Core.Bootstrapper.IsDesignMode Then Return "(DDAccountName Value)"
+            If Bootstrapper.IsDesignMode Then Return "(DDAccountName Value)"
             If ItemModel IsNot Nothing Then
                 Return ItemModel.DDAccountName
             End If
@@ -226,7 +226,7 @@ Partial Public Class DebtorViewModel
     <VSEditor("tblDebtor", "DDAccountNo", MaxLength:=8)>
     Public Property DDAccountNo As String
         Get
-            If Core.Bootstrapper.IsDesignMode Then Return "(DDAccountNo Value)"
+            If Bootstrapper.IsDesignMode Then Return "(DDAccountNo Value)"
             If ItemModel IsNot Nothing Then
                 Return ItemModel.DDAccountNo
             End If
@@ -316,7 +316,7 @@ Partial Public Class DebtorViewModel
     <VSEditor("tblDebtor", "DDAmount")>
     Public Property DDAmount As Decimal
         Get
-            If Core.Bootstrapper.IsDesignMode Then Return 1
+            If Bootstrapper.IsDesignMode Then Return 1
             If ItemModel IsNot Nothing Then
                 Return ItemModel.DDAmount
             End If
@@ -415,7 +415,7 @@ Partial Public Class DebtorViewModel
         Get
             ' CDate parses this text with the current culture. The date is only a designer
             ' sample.
-            If Core.Bootstrapper.IsDesignMode Then Return CDate("01-Jan-2000")
+            If Bootstrapper.IsDesignMode Then Return CDate("01-Jan-2000")
             If ItemModel IsNot Nothing Then
                 ' Only a date that is set is taken from the item model. An empty one falls
                 ' through to the lookup below, so while LKDebtorViewModel is set, a date
@@ -524,7 +524,7 @@ Partial Public Class DebtorViewModel
     <VSEditor("tblDebtor", "DDRef", MaxLength:=50)>
     Public Property DDRef As String
         Get
-            If Core.Bootstrapper.IsDesignMode Then Return "(DDRef Value)"
+            If Bootstrapper.IsDesignMode Then Return "(DDRef Value)"
             If ItemModel IsNot Nothing Then
                 Return ItemModel.DDRef
             End If
@@ -599,7 +599,7 @@ Partial Public Class DebtorViewModel
     <VSEditor("tblDebtor", "DDSortCode", MaxLength:=8)>
     Public Property DDSortCode As String
         Get
-            If Core.Bootstrapper.IsDesignMode Then Return "(DDSortCode Value)"
+            If Bootstrapper.IsDesignMode Then Return "(DDSortCode Value)"
             If ItemModel IsNot Nothing Then
                 Return ItemModel.DDSortCode
             End If
@@ -687,7 +687,7 @@ Partial Public Class DebtorViewModel
     <VSEditor("tblDebtor", "DDStartDate")>
     Public Property DDStartDate As Date?
         Get
-            If Core.Bootstrapper.IsDesignMode Then Return CDate("01-Jan-2000")
+            If Bootstrapper.IsDesignMode Then Return CDate("01-Jan-2000")
             If ItemModel IsNot Nothing Then
                 ' As with DDNextPaymentDate, an empty start date on the item model falls
                 ' through to the lookup's value rather than returning Nothing.
@@ -794,7 +794,7 @@ Partial Public Class DebtorViewModel
     <VSEditor("tblDebtor", "DDSubmittedAmount")>
     Public Property DDSubmittedAmount As Decimal
         Get
-            If Core.Bootstrapper.IsDesignMode Then Return 1
+            If Bootstrapper.IsDesignMode Then Return 1
             If ItemModel IsNot Nothing Then
                 Return ItemModel.DDSubmittedAmount
             End If
@@ -883,7 +883,7 @@ Partial Public Class DebtorViewModel
     <VSEditor("tblDebtor", "DDSubmittedDate")>
     Public Property DDSubmittedDate As Date?
         Get
-            If Core.Bootstrapper.IsDesignMode Then Return CDate("01-Jan-2000")
+            If Bootstrapper.IsDesignMode Then Return CDate("01-Jan-2000")
             If ItemModel IsNot Nothing Then
                 ' An empty submitted date on the item model falls through to the lookup, as
                 ' for the other dates.

@@ -41,7 +41,7 @@ Partial Public Class Debtor_UpdateLastPaymentReminderViewModel
     Public Property LinesUpdated() As Integer
         Get
             ' In design mode the designer always shows 1, whatever the model holds.
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then Return 1
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return 1
             ' With no model loaded the count reads as 0.
             If Me.ItemModel Is Nothing Then Return 0
             Return Me.ItemModel.LinesUpdated
@@ -159,7 +159,7 @@ Partial Public Class Debtor_UpdateLastPaymentReminderViewModel
                    ByVal Attach As Boolean)
         ' In design mode no parent collection is linked and the item is not added to any list, so
         ' ParentCollection stays Nothing.
-        If Not Core.ViewModels.Bootstrapper.IsDesignMode Then
+        If Not Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
             Me.ParentListCollection = ParentCollection
             Me.Attached = Attach
             If Attach Then

@@ -56,15 +56,15 @@ Partial Public Class DepositViewModel
     Public ReadOnly Property Debtor_GiftAidAgreementDate_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("Debtor_GiftAidAgreementDate")
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' Only Browse hides empty values. Any other ViewMode shows the field even when
                     ' it has no date.
                     Select Case ViewMode
-                        Case Models.TortenixCoreEnums.formMode.Browse
+                        Case TortenixCoreEnums.formMode.Browse
                             If Debtor_GiftAidAgreementDate.HasValue = False Then
                                 Return False
                             Else
@@ -113,13 +113,13 @@ Partial Public Class DepositViewModel
     Public ReadOnly Property Debtor_LastPaymentReminder_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("Debtor_LastPaymentReminder")
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Models.TortenixCoreEnums.formMode.Browse
+                        Case TortenixCoreEnums.formMode.Browse
                             ' A missing reminder date hides the field in Browse.
                             If Debtor_LastPaymentReminder.HasValue = False Then
                                 Return False
@@ -167,13 +167,13 @@ Partial Public Class DepositViewModel
     Public ReadOnly Property Debtor_OutstandingBalance_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("Debtor_OutstandingBalance")
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Models.TortenixCoreEnums.formMode.Browse
+                        Case TortenixCoreEnums.formMode.Browse
                             ' A zero balance counts as empty in Browse. A negative balance is not
                             ' zero and stays visible.
                             If Debtor_OutstandingBalance = 0 Then
@@ -219,13 +219,13 @@ Partial Public Class DepositViewModel
     Public ReadOnly Property Debtor_ScheduledPayments_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("Debtor_ScheduledPayments")
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Models.TortenixCoreEnums.formMode.Browse
+                        Case TortenixCoreEnums.formMode.Browse
                             ' Zero scheduled payments hide the field in Browse. Any non-zero
                             ' amount, including a negative one, shows it.
                             If Debtor_ScheduledPayments = 0 Then
@@ -272,13 +272,13 @@ Partial Public Class DepositViewModel
     Public ReadOnly Property Debtor_LastInvoiceDate_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("Debtor_LastInvoiceDate")
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Models.TortenixCoreEnums.formMode.Browse
+                        Case TortenixCoreEnums.formMode.Browse
                             ' A missing invoice date hides the field in Browse.
                             If Debtor_LastInvoiceDate.HasValue = False Then
                                 Return False
@@ -324,13 +324,13 @@ Partial Public Class DepositViewModel
     Public ReadOnly Property Debtor_LastPaymentDate_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("Debtor_LastPaymentDate")
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Models.TortenixCoreEnums.formMode.Browse
+                        Case TortenixCoreEnums.formMode.Browse
                             ' A missing payment date hides the field in Browse.
                             If Debtor_LastPaymentDate.HasValue = False Then
                                 Return False
@@ -392,13 +392,13 @@ Partial Public Class DepositViewModel
     Public ReadOnly Property Debtor_LastCardPaymentStatus_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("Debtor_LastCardPaymentStatus")
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Models.TortenixCoreEnums.formMode.Browse
+                        Case TortenixCoreEnums.formMode.Browse
                             ' In Visual Basic, = treats Nothing as equal to "", so a missing
                             ' status also hides the field here. An unrecognised code is not "", so
                             ' the field stays visible in Browse even though its formatted text is
@@ -424,11 +424,11 @@ Partial Public Class DepositViewModel
     Public ReadOnly Property Debtor_LastCardPaymentStatus_CardExpired_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("Debtor_LastCardPaymentStatus_CardExpired")
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' No ViewMode or value check here, unlike the field-level visibility
                     ' properties.
                     Return True
@@ -441,11 +441,11 @@ Partial Public Class DepositViewModel
     Public ReadOnly Property Debtor_LastCardPaymentStatus_Failed_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("Debtor_LastCardPaymentStatus_Failed")
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Return True
             End Select
             Return False
@@ -454,11 +454,11 @@ Partial Public Class DepositViewModel
     Public ReadOnly Property Debtor_LastCardPaymentStatus_Pending_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("Debtor_LastCardPaymentStatus_Pending")
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Return True
             End Select
             Return False
@@ -467,11 +467,11 @@ Partial Public Class DepositViewModel
     Public ReadOnly Property Debtor_LastCardPaymentStatus_Successful_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("Debtor_LastCardPaymentStatus_Successful")
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Return True
             End Select
             Return False
@@ -480,11 +480,11 @@ Partial Public Class DepositViewModel
     Public ReadOnly Property Debtor_LastCardPaymentStatus_ErrorInProcess_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("Debtor_LastCardPaymentStatus_ErrorInProcess")
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Return True
             End Select
             Return False
@@ -509,13 +509,13 @@ Partial Public Class DepositViewModel
     Public ReadOnly Property Debtor_ContactName_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("Debtor_ContactName")
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Models.TortenixCoreEnums.formMode.Browse
+                        Case TortenixCoreEnums.formMode.Browse
                             ' Nothing also equals "" under =, so a missing contact or an empty
                             ' name both hide the field in Browse.
                             If Debtor_ContactName = "" Then
@@ -551,15 +551,15 @@ Partial Public Class DepositViewModel
     Public ReadOnly Property Debtor_Individual_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("Debtor_Individual")
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' Both branches return True. A False value is not treated as empty, so by
                     ' default this field is shown in Browse as well.
                     Select Case ViewMode
-                        Case Models.TortenixCoreEnums.formMode.Browse
+                        Case TortenixCoreEnums.formMode.Browse
                             Return True
                         Case Else
                             Return True
@@ -587,13 +587,13 @@ Partial Public Class DepositViewModel
     Public ReadOnly Property Debtor_ContactCategory_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("Debtor_ContactCategory")
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Models.TortenixCoreEnums.formMode.Browse
+                        Case TortenixCoreEnums.formMode.Browse
                             ' A category of 0 hides the field in Browse. Any other number,
                             ' including a negative one, shows it.
                             If Debtor_ContactCategory = 0 Then
@@ -628,13 +628,13 @@ Partial Public Class DepositViewModel
     Public ReadOnly Property Debtor_Title_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("Debtor_Title")
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Models.TortenixCoreEnums.formMode.Browse
+                        Case TortenixCoreEnums.formMode.Browse
                             ' An empty or missing title hides the field in Browse.
                             If Debtor_Title = "" Then
                                 Return False
@@ -668,13 +668,13 @@ Partial Public Class DepositViewModel
     Public ReadOnly Property Debtor_FirstName_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("Debtor_FirstName")
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Models.TortenixCoreEnums.formMode.Browse
+                        Case TortenixCoreEnums.formMode.Browse
                             ' An empty or missing first name hides the field in Browse.
                             If Debtor_FirstName = "" Then
                                 Return False
@@ -708,13 +708,13 @@ Partial Public Class DepositViewModel
     Public ReadOnly Property Debtor_LastName_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("Debtor_LastName")
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Models.TortenixCoreEnums.formMode.Browse
+                        Case TortenixCoreEnums.formMode.Browse
                             ' An empty or missing last name hides the field in Browse.
                             If Debtor_LastName = "" Then
                                 Return False
@@ -748,13 +748,13 @@ Partial Public Class DepositViewModel
     Public ReadOnly Property Debtor_AddressLine1_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("Debtor_AddressLine1")
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Models.TortenixCoreEnums.formMode.Browse
+                        Case TortenixCoreEnums.formMode.Browse
                             If Debtor_AddressLine1 = "" Then
                                 Return False
                             Else
@@ -787,13 +787,13 @@ Partial Public Class DepositViewModel
     Public ReadOnly Property Debtor_AddressLine2_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("Debtor_AddressLine2")
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Models.TortenixCoreEnums.formMode.Browse
+                        Case TortenixCoreEnums.formMode.Browse
                             If Debtor_AddressLine2 = "" Then
                                 Return False
                             Else
@@ -826,13 +826,13 @@ Partial Public Class DepositViewModel
     Public ReadOnly Property Debtor_Town_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("Debtor_Town")
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Models.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Models.TortenixCoreEnums.formMode.Browse
+                        Case TortenixCoreEnums.formMode.Browse
                             ' An empty or missing town hides the field in Browse.
                             If Debtor_Town = "" Then
                                 Return False

@@ -91,7 +91,7 @@ Partial Public Class DiaryViewModel
                 Case Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' ViewMode is read on every get, so a change of mode is only reflected
                     ' once the binding asks for this value again.
-                    If ViewMode = Core.CoreEnums.ViewModeEnum.Add Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Add Then
                         If AcademicYearTerm_BreakFromDate1 Is Nothing Then Return False
                         Return True
                     Else
@@ -149,7 +149,7 @@ Partial Public Class DiaryViewModel
                 Case Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' In Add mode an empty end date hides the field even when its start date
                     ' is shown. The two are checked independently.
-                    If ViewMode = Core.CoreEnums.ViewModeEnum.Add Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Add Then
                         If AcademicYearTerm_BreakToDate1 Is Nothing Then Return False
                         Return True
                     Else
@@ -207,7 +207,7 @@ Partial Public Class DiaryViewModel
                 Case Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' Empty in Add mode hides the field; any other view mode shows it
                     ' regardless.
-                    If ViewMode = Core.CoreEnums.ViewModeEnum.Add Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Add Then
                         If AcademicYearTerm_BreakFromDate2 Is Nothing Then Return False
                         Return True
                     Else
@@ -259,7 +259,7 @@ Partial Public Class DiaryViewModel
                 Case Core.TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Core.CoreEnums.ViewModeEnum.Add Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Add Then
                         If AcademicYearTerm_BreakToDate2 Is Nothing Then Return False
                         Return True
                     Else
@@ -315,7 +315,7 @@ Partial Public Class DiaryViewModel
                     Return True
                 Case Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' This field is hidden in Add mode only while the date has no value.
-                    If ViewMode = Core.CoreEnums.ViewModeEnum.Add Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Add Then
                         If AcademicYearTerm_OpenOrganisationInvoicing Is Nothing Then Return False
                         Return True
                     Else
@@ -366,7 +366,7 @@ Partial Public Class DiaryViewModel
                 Case Core.TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Core.CoreEnums.ViewModeEnum.Add Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Add Then
                         If AcademicYearTerm_OpenIndividualInvoicing Is Nothing Then Return False
                         Return True
                     Else
@@ -417,7 +417,7 @@ Partial Public Class DiaryViewModel
                 Case Core.TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Core.CoreEnums.ViewModeEnum.Add Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Add Then
                         If AcademicYearTerm_OpenOrganisationApplicationInvoicing Is Nothing Then Return False
                         Return True
                     Else
@@ -468,7 +468,7 @@ Partial Public Class DiaryViewModel
                 Case Core.TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Core.CoreEnums.ViewModeEnum.Add Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Add Then
                         If AcademicYearTerm_OpenIndividualApplicationInvoicing Is Nothing Then Return False
                         Return True
                     Else
@@ -594,7 +594,7 @@ Partial Public Class DiaryViewModel
                 Case Core.TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Core.CoreEnums.ViewModeEnum.Add Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Add Then
                         ' ActivityRate is the only nullable Guid in this group, so Nothing
                         ' here means no rate is set, and it hides the field in Add mode.
                         If ActivityPlanYear_ActivityRate Is Nothing Then Return False
@@ -674,7 +674,7 @@ Partial Public Class DiaryViewModel
                 Case Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' The empty-code test runs only in Add mode. In other view modes an empty
                     ' code still shows the field, with blank formatted text.
-                    If ViewMode = Core.CoreEnums.ViewModeEnum.Add Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Add Then
                         ' VB string equality treats Nothing as equal to "", so in Add mode
                         ' this field is hidden both when no plan-year row is loaded and when
                         ' the stored code is empty.
@@ -801,7 +801,7 @@ Partial Public Class DiaryViewModel
                 Case Core.TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Core.CoreEnums.ViewModeEnum.Add Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Add Then
                         ' Zero hides the discount in Add mode. That covers a stored zero and
                         ' also a missing plan-year row, because the getter returns 0 for the
                         ' latter.

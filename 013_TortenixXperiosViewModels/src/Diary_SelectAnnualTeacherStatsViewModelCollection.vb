@@ -57,7 +57,7 @@ Public Class Diary_SelectAnnualTeacherStatsViewModelCollection
         End If
         ' This runs on failure as well, so the list is refreshed and its first record selected
         ' either way.
-        RefreshCollectionList(Tortenix.Core.DataEnums.SetCurrentRecordEnum.First)
+        RefreshCollectionList(Tortenix.Xperios.Core.DataEnums.SetCurrentRecordEnum.First)
     End Function
 
 End Class

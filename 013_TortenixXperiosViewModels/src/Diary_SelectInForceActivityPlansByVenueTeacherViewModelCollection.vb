@@ -105,7 +105,7 @@ Public Class Diary_SelectInForceActivityPlansByVenueTeacherViewModelCollection
 
         ' This runs even when the reply failed, then selects the first record of whatever the list
         ' holds.
-        Me.RefreshCollectionList(Tortenix.Core.DataEnums.SetCurrentRecordEnum.First)
+        Me.RefreshCollectionList(Tortenix.Xperios.Core.DataEnums.SetCurrentRecordEnum.First)
 
     End Function
 

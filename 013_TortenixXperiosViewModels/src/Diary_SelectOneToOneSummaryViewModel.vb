@@ -116,14 +116,14 @@ Public Class Diary_SelectOneToOneSummaryViewModel
             ' User code decides first: Hidden and Visible are final, UseDefault falls through to
             ' the built-in rule, and any other value hides the field.
             Select Case Me.UserCodeCheckVisibility("Assessment")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
                     ' In Browse mode an empty field is hidden. In any other view mode it is shown
                     ' so it can be filled in.
-                    If Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                    If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                         If Me.Assessment Is Nothing Then
                             Return False
                         Else
@@ -199,12 +199,12 @@ Public Class Diary_SelectOneToOneSummaryViewModel
     Public ReadOnly Property Description_Visible As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("Description")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
-                    If Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
+                    If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                         ' VB's string = treats Nothing and "" alike, so in Browse mode a Nothing
                         ' description is hidden as well.
                         If Me.Description = "" Then
@@ -275,12 +275,12 @@ Public Class Diary_SelectOneToOneSummaryViewModel
     Public ReadOnly Property Duration_Visible As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("Duration")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
-                    If Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
+                    If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                         ' A zero duration counts as empty for Browse-mode visibility.
                         If Me.Duration = 0 Then
                             Return False
@@ -378,12 +378,12 @@ Public Class Diary_SelectOneToOneSummaryViewModel
     Public ReadOnly Property LessonsAttendedCount_Visible As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("LessonsAttendedCount")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
-                    If Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
+                    If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                         ' With a nullable Integer, Nothing = 0 evaluates to Nothing, which If
                         ' treats as False. A missing count therefore falls to the Else and stays
                         ' visible in Browse mode, while an explicit 0 is hidden.
@@ -477,12 +477,12 @@ Public Class Diary_SelectOneToOneSummaryViewModel
     Public ReadOnly Property LessonsMissedCount_Visible As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("LessonsMissedCount")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
-                    If Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
+                    If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                         ' Nothing = 0 on a nullable Integer yields Nothing, which If treats as
                         ' False. A missing count stays visible in Browse mode; only an explicit 0
                         ' hides it.
@@ -556,14 +556,14 @@ Public Class Diary_SelectOneToOneSummaryViewModel
     Public ReadOnly Property MadeUp_Visible As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("MadeUp")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
                     ' Both branches return True, so under UseDefault this flag is visible in every
                     ' view mode. Only user code can hide it.
-                    If Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                    If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                         Return True
                     Else
                         Return True
@@ -627,13 +627,13 @@ Public Class Diary_SelectOneToOneSummaryViewModel
     Public ReadOnly Property MakeUp_Visible As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("MakeUp")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
                     ' Both branches return True, so under UseDefault this flag is always visible.
-                    If Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                    If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                         Return True
                     Else
                         Return True
@@ -744,12 +744,12 @@ Public Class Diary_SelectOneToOneSummaryViewModel
     Public ReadOnly Property PayClaimProcessed_Visible As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("PayClaimProcessed")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
-                    If Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
+                    If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                         ' In Browse mode a lesson with no processed pay claim hides this field.
                         If Me.PayClaimProcessed Is Nothing = True Then
                             Return False
@@ -821,14 +821,14 @@ Public Class Diary_SelectOneToOneSummaryViewModel
     Public ReadOnly Property PupilDiaryID_Visible As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("PupilDiaryID")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
                     ' Both branches return True, so under UseDefault the pupil diary identifier is
                     ' always visible.
-                    If Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                    If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                         Return True
                     Else
                         Return True
@@ -924,12 +924,12 @@ Public Class Diary_SelectOneToOneSummaryViewModel
     Public ReadOnly Property RegisterKey_Visible As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("RegisterKey")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
-                    If Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
+                    If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                         If Me.RegisterKey Is Nothing Then
                             Return False
                         Else
@@ -1000,12 +1000,12 @@ Public Class Diary_SelectOneToOneSummaryViewModel
     Public ReadOnly Property SessionNo_Visible As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("SessionNo")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
-                    If Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
+                    If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                         If Me.SessionNo = 0 Then
                             Return False
                         Else
@@ -1115,12 +1115,12 @@ Public Class Diary_SelectOneToOneSummaryViewModel
     Public ReadOnly Property StartDateTime_Visible As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("StartDateTime")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
-                    If Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
+                    If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                         If Me.StartDateTime Is Nothing = True Then
                             Return False
                         Else
@@ -1217,12 +1217,12 @@ Public Class Diary_SelectOneToOneSummaryViewModel
     Public ReadOnly Property TaskResult_Visible As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("TaskResult")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
-                    If Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
+                    If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                         ' In Browse mode a lesson with no task result hides this field.
                         If Me.TaskResult Is Nothing Then
                             Return False
@@ -1292,14 +1292,14 @@ Public Class Diary_SelectOneToOneSummaryViewModel
     Public ReadOnly Property TeacherDiaryID_Visible As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("TeacherDiaryID")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
                     ' Both branches return True, so under UseDefault this identifier is always
                     ' visible.
-                    If Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                    If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                         Return True
                     Else
                         Return True
@@ -1367,14 +1367,14 @@ Public Class Diary_SelectOneToOneSummaryViewModel
     Public ReadOnly Property TeacherID_Visible As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("TeacherID")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
                     ' Both branches return True, so under UseDefault this identifier is always
                     ' visible.
-                    If Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                    If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                         Return True
                     Else
                         Return True

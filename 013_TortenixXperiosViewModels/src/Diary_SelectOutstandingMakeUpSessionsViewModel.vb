@@ -834,7 +834,7 @@ Public Class Diary_SelectOutstandingMakeUpSessionsViewModel
 
 
     Public Sub New(ParentCollection As Diary_SelectOutstandingMakeUpSessionsViewModelCollection, Attach As Boolean)
-        If Core.ViewModels.Bootstrapper.IsDesignMode = False Then
+        If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode = False Then
             ' ParentListCollection must be assigned before the row is added, because
             ' ParentCollection reads it back. In design mode no parent is linked, so
             ' ParentCollection stays Nothing.

@@ -66,7 +66,7 @@ Public Class Diary_SelectOutstandingTaskResultsByTeacherViewModelCollection
 		End If
 		' This runs whether or not the load succeeded, so the current record is reset to the first
 		' item even after a failed reply.
-		RefreshCollectionList(Tortenix.Core.DataEnums.SetCurrentRecordEnum.First)
+		RefreshCollectionList(Tortenix.Xperios.Core.DataEnums.SetCurrentRecordEnum.First)
 	End Function
 
 

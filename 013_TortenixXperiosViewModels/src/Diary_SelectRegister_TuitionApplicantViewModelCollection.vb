@@ -61,7 +61,7 @@ Public Class Diary_SelectRegister_TuitionApplicantViewModelCollection : Inherits
         RaisePropertyChanged(NameOf(vmList))
 
         ' The first record is selected only after the reload finishes.
-        Me.RefreshCollectionList(Tortenix.Core.DataEnums.SetCurrentRecordEnum.First)
+        Me.RefreshCollectionList(Tortenix.Xperios.Core.DataEnums.SetCurrentRecordEnum.First)
 
     End Function
 

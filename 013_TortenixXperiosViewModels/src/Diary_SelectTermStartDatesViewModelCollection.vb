@@ -69,7 +69,7 @@ Public Class Diary_SelectTermStartDatesViewModelCollection
     End If
     ' This runs on failure too, so the view is refreshed and the initial row is selected either
     ' way.
-    Me.RefreshCollectionList(Tortenix.Core.DataEnums.SetCurrentRecordEnum.SetInitialRow)
+    Me.RefreshCollectionList(Tortenix.Xperios.Core.DataEnums.SetCurrentRecordEnum.SetInitialRow)
 
   End Function
 

@@ -52,7 +52,7 @@ Partial Public Class DiscountCodeViewModel
             ' When xpEOP is not 0 the getter body is compiled out and returns the type's default:
             ' Nothing for String, False for Boolean, 0 for numbers. In the designer there is no
             ' loaded record, so a fixed placeholder gives the layout something to show.
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode = True Then
+            If Bootstrapper.IsDesignMode = True Then
                 Return "(DelegateType4 Value)"
             Else
                 ' The ?. means a card with no linked service type yields Nothing here instead of
@@ -112,7 +112,7 @@ Partial Public Class DiscountCodeViewModel
         Get
 #If xpEOP = 0 Then
 
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode = True Then
+            If Bootstrapper.IsDesignMode = True Then
                 Return False
             Else
                 Return Me.ServiceType_ServiceTypeLK?.ShowInCatalog
@@ -163,7 +163,7 @@ Partial Public Class DiscountCodeViewModel
 
             ' The placeholder is a non-null Guid, so in the designer the Is Nothing check in the
             ' _Visible getter never hides this field.
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode = True Then
+            If Bootstrapper.IsDesignMode = True Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
                 Return Me.ServiceType_ServiceTypeLK?.NoteOfInterestArea
@@ -217,7 +217,7 @@ Partial Public Class DiscountCodeViewModel
         Get
 #If xpEOP = 0 Then
 
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode = True Then
+            If Bootstrapper.IsDesignMode = True Then
                 Return False
             Else
                 Return Me.ServiceType_ServiceTypeLK?.RequestAdditionalContactsIfAdult
@@ -264,7 +264,7 @@ Partial Public Class DiscountCodeViewModel
         Get
 #If xpEOP = 0 Then
 
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode = True Then
+            If Bootstrapper.IsDesignMode = True Then
                 ' "N" is one of the codes mapped in _Formatted, so the designer shows "None" for
                 ' this field.
                 Return "N"
@@ -409,7 +409,7 @@ Partial Public Class DiscountCodeViewModel
         Get
 #If xpEOP = 0 Then
 
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode = True Then
+            If Bootstrapper.IsDesignMode = True Then
                 ' The placeholder is nonzero, so in the designer the zero check in the _Visible
                 ' getter does not hide the field.
                 Return 1
@@ -472,7 +472,7 @@ Partial Public Class DiscountCodeViewModel
         Get
 #If xpEOP = 0 Then
 
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode = True Then
+            If Bootstrapper.IsDesignMode = True Then
                 Return 1
             Else
                 Return Me.ServiceType_ServiceTypeLK?.MultiActivityAdultDiscount
@@ -532,7 +532,7 @@ Partial Public Class DiscountCodeViewModel
         Get
 #If xpEOP = 0 Then
 
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode = True Then
+            If Bootstrapper.IsDesignMode = True Then
                 ' The placeholder is nonzero, so the designer shows the field.
                 Return 1
             Else
@@ -583,7 +583,7 @@ Partial Public Class DiscountCodeViewModel
         Get
 #If xpEOP = 0 Then
 
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode = True Then
+            If Bootstrapper.IsDesignMode = True Then
                 Return False
             Else
                 Return Me.ServiceType_ServiceTypeLK?.SendWithdrawalEmail
@@ -630,7 +630,7 @@ Partial Public Class DiscountCodeViewModel
         Get
 #If xpEOP = 0 Then
 
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode = True Then
+            If Bootstrapper.IsDesignMode = True Then
                 Return False
             Else
                 Return Me.ServiceType_ServiceTypeLK?.SendTransferEmail
@@ -677,7 +677,7 @@ Partial Public Class DiscountCodeViewModel
         Get
 #If xpEOP = 0 Then
 
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode = True Then
+            If Bootstrapper.IsDesignMode = True Then
                 Return False
             Else
                 Return Me.ServiceType_ServiceTypeLK?.SendNextLessonEmail
@@ -724,7 +724,7 @@ Partial Public Class DiscountCodeViewModel
         Get
 #If xpEOP = 0 Then
 
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode = True Then
+            If Bootstrapper.IsDesignMode = True Then
                 Return False
             Else
                 Return Me.ServiceType_ServiceTypeLK?.SendWithdrawalAndTransferToTeacherEmail
@@ -771,7 +771,7 @@ Partial Public Class DiscountCodeViewModel
         Get
 #If xpEOP = 0 Then
 
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode = True Then
+            If Bootstrapper.IsDesignMode = True Then
                 Return False
             Else
                 Return Me.ServiceType_ServiceTypeLK?.SendResourceAssignedEmail
@@ -818,7 +818,7 @@ Partial Public Class DiscountCodeViewModel
         Get
 #If xpEOP = 0 Then
 
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode = True Then
+            If Bootstrapper.IsDesignMode = True Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
                 Return Me.ServiceType_ServiceTypeLK?.ResourceServiceType
@@ -872,7 +872,7 @@ Partial Public Class DiscountCodeViewModel
         Get
 #If xpEOP = 0 Then
 
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode = True Then
+            If Bootstrapper.IsDesignMode = True Then
                 Return "(AssignmentInfo Value)"
             Else
                 Return Me.ServiceType_ServiceTypeLK?.AssignmentInfo
@@ -926,7 +926,7 @@ Partial Public Class DiscountCodeViewModel
         Get
 #If xpEOP = 0 Then
 
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode = True Then
+            If Bootstrapper.IsDesignMode = True Then
                 Return "(ApplicationText Value)"
             Else
                 Return Me.ServiceType_ServiceTypeLK?.ApplicationText
@@ -978,7 +978,7 @@ Partial Public Class DiscountCodeViewModel
         Get
 #If xpEOP = 0 Then
 
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode = True Then
+            If Bootstrapper.IsDesignMode = True Then
                 Return "(AcceptedText Value)"
             Else
                 Return Me.ServiceType_ServiceTypeLK?.AcceptedText
@@ -1030,7 +1030,7 @@ Partial Public Class DiscountCodeViewModel
         Get
 #If xpEOP = 0 Then
 
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode = True Then
+            If Bootstrapper.IsDesignMode = True Then
                 Return "(OfferAcceptanceInfo Value)"
             Else
                 Return Me.ServiceType_ServiceTypeLK?.OfferAcceptanceInfo

@@ -10,7 +10,7 @@ Partial Public Class EventDelegateViewModel
 	Public ReadOnly Property Debtor_Archive As Boolean
 		Get
 			' Nothing converts to False for a Boolean, so design mode reads as not archived.
-			If Core.ViewModels.Bootstrapper.IsDesignMode Then Return Nothing
+			If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return Nothing
 			Dim lkValue As LKDebtorViewModel = Me.Debtor_DebtorLK
 			' No linked debtor record also reads as not archived.
 			If lkValue Is Nothing Then Return Nothing
@@ -116,7 +116,7 @@ Partial Public Class EventDelegateViewModel
 		Get
 			' Design mode returns placeholder text, so the designer has something to show
 			' without a record.
-			If Core.ViewModels.Bootstrapper.IsDesignMode Then Return "(DisplayName)"
+			If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return "(DisplayName)"
 			' Nothing when no discount code record resolves.
 			Return Me.DiscountCodeID_DiscountCodeLK?.DisplayName
 		End Get
@@ -159,7 +159,7 @@ Partial Public Class EventDelegateViewModel
 		Get
 			' The design-time sample is 1, which is non-zero, so the field stays visible under
 			' the default view-mode rule.
-			If Core.ViewModels.Bootstrapper.IsDesignMode Then Return 1
+			If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return 1
 			Return Me.DiscountCodeID_DiscountCodeLK?.DiscountCodeValue
 		End Get
 	End Property
@@ -202,7 +202,7 @@ Partial Public Class EventDelegateViewModel
 				Case TortenixCoreEnums.CheckVisibilityEnum.Show
 					Return True
 				Case TortenixCoreEnums.CheckVisibilityEnum.NotDefined
-					If Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+					If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
 						' A value of 0 counts as empty and is hidden in view mode; edit mode
 						' still shows it.
 						If Me.DiscountCodeID_DiscountCodeValue = 0 Then Return False 'Empty, so do not display.
@@ -223,7 +223,7 @@ Partial Public Class EventDelegateViewModel
 	<Core.VSEditor("tblDiscountCode", "NoOfUses")>
 	Public ReadOnly Property DiscountCodeID_NoOfUses As Integer
 		Get
-			If Core.ViewModels.Bootstrapper.IsDesignMode Then Return 1
+			If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return 1
 			Return Me.DiscountCodeID_DiscountCodeLK?.NoOfUses
 		End Get
 	End Property
@@ -251,7 +251,7 @@ Partial Public Class EventDelegateViewModel
 				Case TortenixCoreEnums.CheckVisibilityEnum.Show
 					Return True
 				Case TortenixCoreEnums.CheckVisibilityEnum.NotDefined
-					If Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+					If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
 						' A count of 0 counts as empty and is hidden in view mode; edit mode
 						' still shows it.
 						If Me.DiscountCodeID_NoOfUses = 0 Then Return False 'Empty, so do not display.
@@ -272,7 +272,7 @@ Partial Public Class EventDelegateViewModel
 	<Core.VSEditor("tblDiscountCode", "NoUsed")>
 	Public ReadOnly Property DiscountCodeID_NoUsed As Integer
 		Get
-			If Core.ViewModels.Bootstrapper.IsDesignMode Then Return 1
+			If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return 1
 			Return Me.DiscountCodeID_DiscountCodeLK?.NoUsed
 		End Get
 	End Property
@@ -300,7 +300,7 @@ Partial Public Class EventDelegateViewModel
 				Case TortenixCoreEnums.CheckVisibilityEnum.Show
 					Return True
 				Case TortenixCoreEnums.CheckVisibilityEnum.NotDefined
-					If Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+					If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
 						' A count of 0 counts as empty and is hidden in view mode; edit mode
 						' still shows it.
 						If Me.DiscountCodeID_NoUsed = 0 Then Return False 'Empty, so do not display.
@@ -321,7 +321,7 @@ Partial Public Class EventDelegateViewModel
 	<Core.VSEditor("tblDiscountCode", "Email", MaxLength:=100)>
 	Public ReadOnly Property DiscountCodeID_Email As String
 		Get
-			If Core.ViewModels.Bootstrapper.IsDesignMode Then Return "(Email Value)"
+			If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return "(Email Value)"
 			Return Me.DiscountCodeID_DiscountCodeLK?.Email
 		End Get
 	End Property
@@ -349,7 +349,7 @@ Partial Public Class EventDelegateViewModel
 				Case TortenixCoreEnums.CheckVisibilityEnum.Show
 					Return True
 				Case TortenixCoreEnums.CheckVisibilityEnum.NotDefined
-					If Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+					If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
 						If Me.DiscountCodeID_Email = "" Then Return False 'Empty, so do not display.
 						Return True 'Show the code
 					Else
@@ -368,7 +368,7 @@ Partial Public Class EventDelegateViewModel
 	<Core.VSEditor("tblDiscountCode", "ServiceType")>
 	Public ReadOnly Property DiscountCodeID_ServiceType As Guid?
 		Get
-			If Core.ViewModels.Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000") 'Default Design-Time ID
+			If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000") 'Default Design-Time ID
 			Return Me.DiscountCodeID_DiscountCodeLK?.ServiceType
 		End Get
 	End Property
@@ -396,7 +396,7 @@ Partial Public Class EventDelegateViewModel
 				Case TortenixCoreEnums.CheckVisibilityEnum.Show
 					Return True
 				Case TortenixCoreEnums.CheckVisibilityEnum.NotDefined
-					If Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+					If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
 						' For the Guid? fields only Nothing counts as empty; any ID keeps the
 						' field visible in view mode.
 						If Me.DiscountCodeID_ServiceType Is Nothing Then Return False 'Empty, so do not display.
@@ -417,7 +417,7 @@ Partial Public Class EventDelegateViewModel
 	<Core.VSEditor("tblDiscountCode", "ActivitySection")>
 	Public ReadOnly Property DiscountCodeID_ActivitySection As Guid?
 		Get
-			If Core.ViewModels.Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000") 'Default Design-Time ID
+			If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000") 'Default Design-Time ID
 			Return Me.DiscountCodeID_DiscountCodeLK?.ActivitySection
 		End Get
 	End Property
@@ -445,7 +445,7 @@ Partial Public Class EventDelegateViewModel
 				Case TortenixCoreEnums.CheckVisibilityEnum.Show
 					Return True
 				Case TortenixCoreEnums.CheckVisibilityEnum.NotDefined
-					If Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+					If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
 						If Me.DiscountCodeID_ActivitySection Is Nothing Then Return False 'Empty, so do not display.
 						Return True 'Show the code
 					Else
@@ -464,7 +464,7 @@ Partial Public Class EventDelegateViewModel
 	<Core.VSEditor("tblDiscountCode", "ActivityLevel")>
 	Public ReadOnly Property DiscountCodeID_ActivityLevel As Guid?
 		Get
-			If Core.ViewModels.Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000") 'Default Design-Time ID
+			If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000") 'Default Design-Time ID
 			Return Me.DiscountCodeID_DiscountCodeLK?.ActivityLevel
 		End Get
 	End Property
@@ -492,7 +492,7 @@ Partial Public Class EventDelegateViewModel
 				Case TortenixCoreEnums.CheckVisibilityEnum.Show
 					Return True
 				Case TortenixCoreEnums.CheckVisibilityEnum.NotDefined
-					If Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+					If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
 						If Me.DiscountCodeID_ActivityLevel Is Nothing Then Return False 'Empty, so do not display.
 						Return True 'Show the code
 					Else
@@ -511,7 +511,7 @@ Partial Public Class EventDelegateViewModel
 	<Core.VSEditor("tblDiscountCode", "Audition")>
 	Public ReadOnly Property DiscountCodeID_Audition As Guid?
 		Get
-			If Core.ViewModels.Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000") 'Default Design-Time ID
+			If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000") 'Default Design-Time ID
 			Return Me.DiscountCodeID_DiscountCodeLK?.Audition
 		End Get
 	End Property
@@ -539,7 +539,7 @@ Partial Public Class EventDelegateViewModel
 				Case TortenixCoreEnums.CheckVisibilityEnum.Show
 					Return True
 				Case TortenixCoreEnums.CheckVisibilityEnum.NotDefined
-					If Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+					If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
 						If Me.DiscountCodeID_Audition Is Nothing Then Return False 'Empty, so do not display.
 						Return True 'Show the code
 					Else
@@ -558,7 +558,7 @@ Partial Public Class EventDelegateViewModel
 	<Core.VSEditor("tblDiscountCode", "ExamSession")>
 	Public ReadOnly Property DiscountCodeID_ExamSession As Guid?
 		Get
-			If Core.ViewModels.Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000") 'Default Design-Time ID
+			If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000") 'Default Design-Time ID
 			Return Me.DiscountCodeID_DiscountCodeLK?.ExamSession
 		End Get
 	End Property
@@ -586,7 +586,7 @@ Partial Public Class EventDelegateViewModel
 				Case TortenixCoreEnums.CheckVisibilityEnum.Show
 					Return True
 				Case TortenixCoreEnums.CheckVisibilityEnum.NotDefined
-					If Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+					If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
 						If Me.DiscountCodeID_ExamSession Is Nothing Then Return False 'Empty, so do not display.
 						Return True 'Show the code
 					Else
@@ -605,7 +605,7 @@ Partial Public Class EventDelegateViewModel
 	<Core.VSEditor("tblDiscountCode", "EventID")>
 	Public ReadOnly Property DiscountCodeID_EventID As Guid?
 		Get
-			If Core.ViewModels.Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000") 'Default Design-Time ID
+			If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000") 'Default Design-Time ID
 			Return Me.DiscountCodeID_DiscountCodeLK?.EventID
 		End Get
 	End Property

@@ -153,15 +153,15 @@ ScanTheList:
             ' A user setting of Hidden or Visible overrides everything. Only NotSet falls
             ' through to the defaults below, and any other enum value hides the field.
             Select Case UserCodeCheckVisibility(NameOf(Subsidy_SubsidyDsc))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotSet
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotSet
                     Select Case Me.ViewMode
                         ' In text-box mode an empty field is hidden rather than shown as a
                         ' blank box. Every other view mode shows it.
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.TextBoxes
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.TextBoxes
                             ' In Visual Basic a Nothing string compares equal to "". A booking
                             ' with no subsidy record therefore also hides this field.
                             If Me.Subsidy_SubsidyDsc = "" Then
@@ -208,13 +208,13 @@ ScanTheList:
     Public ReadOnly Property Subsidy_SubsidyFullDsc_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility(NameOf(Subsidy_SubsidyFullDsc))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotSet
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotSet
                     Select Case Me.ViewMode
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.TextBoxes
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.TextBoxes
                             ' The rule is the same as for the short description: Nothing or ""
                             ' hides the field in text-box mode.
                             If Me.Subsidy_SubsidyFullDsc = "" Then
@@ -261,11 +261,11 @@ ScanTheList:
         Get
             ' The view mode has no effect here. NotSet always shows the field.
             Select Case UserCodeCheckVisibility(NameOf(Subsidy_SchoolID))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotSet
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotSet
                     Dim LabelsBelow = Me.ViewMode
                     Return True
                 Case Else
@@ -328,13 +328,13 @@ ScanTheList:
     Public ReadOnly Property Subsidy_SubsidyType_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility(NameOf(Subsidy_SubsidyType))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotSet
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotSet
                     Select Case Me.ViewMode
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.TextBoxes
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.TextBoxes
                             ' An empty or missing type code hides the field in text-box mode.
                             If Me.Subsidy_SubsidyType = "" Then
                                 Return False
@@ -356,11 +356,11 @@ ScanTheList:
     Public ReadOnly Property Subsidy_SubsidyType_PercentageSubsidy_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility("Subsidy_SubsidyType_PercentageSubsidy")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotSet
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotSet
                     Return True
                 Case Else
                     Return False
@@ -373,11 +373,11 @@ ScanTheList:
     Public ReadOnly Property Subsidy_SubsidyType_ValueSubsidy_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility("Subsidy_SubsidyType_ValueSubsidy")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotSet
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotSet
                     Return True
                 Case Else
                     Return False
@@ -428,13 +428,13 @@ ScanTheList:
     Public ReadOnly Property Subsidy_SubsidyValue_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility(NameOf(Subsidy_SubsidyValue))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotSet
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotSet
                     Select Case Me.ViewMode
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.TextBoxes
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.TextBoxes
                             ' In text-box mode a value of 0 is hidden. That includes the 0
                             ' returned when there is no subsidy record.
                             If Me.Subsidy_SubsidyValue = 0 Then
@@ -484,11 +484,11 @@ ScanTheList:
             ' Flags ignore the view mode. NotSet always shows them, so a False flag still
             ' appears in text-box mode.
             Select Case UserCodeCheckVisibility(NameOf(Subsidy_SubsidyCoversOutOfSchoolActivity))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotSet
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotSet
                     Dim LabelsBelow = Me.ViewMode
                     Return True
                 Case Else
@@ -526,11 +526,11 @@ ScanTheList:
     Public ReadOnly Property Subsidy_SubsidyCoversTuition_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility(NameOf(Subsidy_SubsidyCoversTuition))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotSet
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotSet
                     Dim LabelsBelow = Me.ViewMode
                     Return True
                 Case Else
@@ -568,11 +568,11 @@ ScanTheList:
     Public ReadOnly Property Subsidy_SubsidyCoversHire_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility(NameOf(Subsidy_SubsidyCoversHire))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotSet
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotSet
                     Dim LabelsBelow = Me.ViewMode
                     Return True
                 Case Else
@@ -614,11 +614,11 @@ ScanTheList:
             ' School years follow the flag rule: NotSet shows them in every view mode, even
             ' when the value is 0.
             Select Case UserCodeCheckVisibility(NameOf(Subsidy_FromSchoolYear))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotSet
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotSet
                     Dim LabelsBelow = Me.ViewMode
                     Return True
                 Case Else
@@ -657,11 +657,11 @@ ScanTheList:
     Public ReadOnly Property Subsidy_ToSchoolYear_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility(NameOf(Subsidy_ToSchoolYear))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotSet
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotSet
                     Dim LabelsBelow = Me.ViewMode
                     Return True
                 Case Else
@@ -699,11 +699,11 @@ ScanTheList:
     Public ReadOnly Property Subsidy_LimitToOne_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility(NameOf(Subsidy_LimitToOne))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotSet
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotSet
                     Dim LabelsBelow = Me.ViewMode
                     Return True
                 Case Else
@@ -741,11 +741,11 @@ ScanTheList:
     Public ReadOnly Property Subsidy_OfferApplicants_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility(NameOf(Subsidy_OfferApplicants))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotSet
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotSet
                     Dim LabelsBelow = Me.ViewMode
                     Return True
                 Case Else
@@ -783,11 +783,11 @@ ScanTheList:
     Public ReadOnly Property Subsidy_Archive_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility(NameOf(Subsidy_Archive))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotSet
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotSet
                     Dim LabelsBelow = Me.ViewMode
                     Return True
                 Case Else

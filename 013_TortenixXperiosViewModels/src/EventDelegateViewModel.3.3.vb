@@ -21,14 +21,14 @@ Partial Public Class EventDelegateViewModel
             ' User code decides first. Hidden and Visible are final, and only UseDefaultLogic
             ' falls through to the built-in rule.
             Select Case UserCodeCheckVisibility("DelegateType3Qty")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefaultLogic
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefaultLogic
                     ' Browse mode hides a zero quantity. Every other view mode shows the field so
                     ' it can be edited.
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                         ' Goes through the property getter, so a value coming from the
                         ' LKEventDelegateViewModel lookup also counts.
                         If DelegateType3Qty = 0 Then Return False
@@ -91,12 +91,12 @@ Partial Public Class EventDelegateViewModel
     Public Overrides ReadOnly Property DelegateType4Qty_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("DelegateType4Qty")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefaultLogic
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefaultLogic
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                         ' A zero quantity hides in Browse mode, as for DelegateType3Qty.
                         If DelegateType4Qty = 0 Then Return False
                         Return True
@@ -175,12 +175,12 @@ Partial Public Class EventDelegateViewModel
     Public Overrides ReadOnly Property DepositAmt_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("DepositAmt")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefaultLogic
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefaultLogic
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                         ' Decimal equality ignores scale, so 0.00 counts as zero and hides the
                         ' amount in Browse mode. Negative amounts are not zero and stay visible.
                         If DepositAmt = 0 Then Return False
@@ -253,12 +253,12 @@ Partial Public Class EventDelegateViewModel
     Public Overrides ReadOnly Property DepositBursary1Amt_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("DepositBursary1Amt")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefaultLogic
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefaultLogic
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                         ' A zero bursary amount hides in Browse mode; 0.00 counts as zero.
                         If DepositBursary1Amt = 0 Then Return False
                         Return True
@@ -329,12 +329,12 @@ Partial Public Class EventDelegateViewModel
     Public Overrides ReadOnly Property DepositBursary2Amt_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("DepositBursary2Amt")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefaultLogic
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefaultLogic
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                         ' A zero bursary amount hides in Browse mode; 0.00 counts as zero.
                         If DepositBursary2Amt = 0 Then Return False
                         Return True
@@ -405,12 +405,12 @@ Partial Public Class EventDelegateViewModel
     Public Overrides ReadOnly Property DepositDiscountCodeAmt_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("DepositDiscountCodeAmt")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefaultLogic
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefaultLogic
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                         ' A zero discount amount hides in Browse mode; 0.00 counts as zero.
                         If DepositDiscountCodeAmt = 0 Then Return False
                         Return True
@@ -481,12 +481,12 @@ Partial Public Class EventDelegateViewModel
     Public Overrides ReadOnly Property DepositGoodsValue_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("DepositGoodsValue")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefaultLogic
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefaultLogic
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                         ' A zero goods value hides in Browse mode; 0.00 counts as zero.
                         If DepositGoodsValue = 0 Then Return False
                         Return True
@@ -583,12 +583,12 @@ Partial Public Class EventDelegateViewModel
     Public Overrides ReadOnly Property DepositInvoiceTransID_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("DepositInvoiceTransID")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefaultLogic
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefaultLogic
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                         ' In Browse mode the field hides when no invoice ID is set. In other modes
                         ' it shows, so an ID can be chosen.
                         If DepositInvoiceTransID Is Nothing Then Return False

@@ -132,10 +132,10 @@ Partial Public Class EventDelegateViewModel
         Get
             'Example: return false if the value is zero and view mode is non edit mode
             Select Case UserCodeCheckVisibility(NameOf(AdditionalInformationForm))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.IsNotVisible : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.IsVisible : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.IsConditionallyVisible
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.NonEdit Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.IsNotVisible : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.IsVisible : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.IsConditionallyVisible
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.NonEdit Then
                         ' Not X IsNot Nothing reads as X Is Nothing, so an unset form is hidden
                         ' only in NonEdit mode.
                         If Not AdditionalInformationForm IsNot Nothing Then
@@ -226,10 +226,10 @@ Partial Public Class EventDelegateViewModel
         Get
             'Example: return false if the value is zero and view mode is non edit mode
             Select Case UserCodeCheckVisibility(NameOf(AdditionalInformationXML))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.IsNotVisible : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.IsVisible : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.IsConditionallyVisible
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.NonEdit Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.IsNotVisible : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.IsVisible : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.IsConditionallyVisible
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.NonEdit Then
                         ' In Visual Basic, comparing a String with "" using = is also True for
                         ' Nothing. Both a missing and an empty XML value are therefore hidden in
                         ' NonEdit mode.
@@ -320,10 +320,10 @@ Partial Public Class EventDelegateViewModel
         Get
             'Example: return false if the value is zero and view mode is non edit mode
             Select Case UserCodeCheckVisibility(NameOf(ApplicationDateTime))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.IsNotVisible : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.IsVisible : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.IsConditionallyVisible
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.NonEdit Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.IsNotVisible : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.IsVisible : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.IsConditionallyVisible
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.NonEdit Then
                         ' Date.MinValue stands for "no date", which covers both an unset model
                         ' value and the absence of any source.
                         If ApplicationDateTime = Date.MinValue Then
@@ -394,10 +394,10 @@ Partial Public Class EventDelegateViewModel
         Get
             'Example: return false if the value is zero and view mode is non edit mode
             Select Case UserCodeCheckVisibility(NameOf(ApplicationRef))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.IsNotVisible : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.IsVisible : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.IsConditionallyVisible
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.NonEdit Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.IsNotVisible : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.IsVisible : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.IsConditionallyVisible
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.NonEdit Then
                         ' Like the XML check, this hides a Nothing reference as well as an empty
                         ' one.
                         If ApplicationRef = "" Then
@@ -500,10 +500,10 @@ Partial Public Class EventDelegateViewModel
         Get
             'Example: return false if the value is zero and view mode is non edit mode
             Select Case UserCodeCheckVisibility(NameOf(Booker))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.IsNotVisible : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.IsVisible : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.IsConditionallyVisible
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.NonEdit Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.IsNotVisible : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.IsVisible : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.IsConditionallyVisible
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.NonEdit Then
                         ' True when Booker is unset. In NonEdit mode that hides the field, while
                         ' edit modes still show it so a value can be entered.
                         If Not Booker IsNot Nothing Then
@@ -620,10 +620,10 @@ Partial Public Class EventDelegateViewModel
         Get
             'Example: return false if the value is zero and view mode is non edit mode
             Select Case UserCodeCheckVisibility(NameOf(Bursary1))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.IsNotVisible : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.IsVisible : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.IsConditionallyVisible
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.NonEdit Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.IsNotVisible : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.IsVisible : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.IsConditionallyVisible
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.NonEdit Then
                         ' True when Bursary1 is unset, so it is hidden only while viewing in
                         ' NonEdit mode.
                         If Not Bursary1 IsNot Nothing Then
@@ -713,10 +713,10 @@ Partial Public Class EventDelegateViewModel
         Get
             'Example: return false if the value is zero and view mode is non edit mode
             Select Case UserCodeCheckVisibility(NameOf(Bursary1Amt))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.IsNotVisible : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.IsVisible : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.IsConditionallyVisible
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.NonEdit Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.IsNotVisible : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.IsVisible : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.IsConditionallyVisible
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.NonEdit Then
                         ' In NonEdit mode a zero amount is hidden, whether it was stored or came
                         ' from having no model or LK item.
                         If Bursary1Amt = 0 Then

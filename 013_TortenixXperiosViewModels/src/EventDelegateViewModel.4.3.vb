@@ -14,12 +14,12 @@ Partial Public Class EventDelegateViewModel
       ' the default rule, search view hides a zero value, for example 0 hidden and 12.50 shown,
       ' while standard view always shows the field.
       Select Case Me.UserCodeCheckVisibility("DepositVATValue")
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False
+        Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False
           Return False
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True
+        Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True
           Return True
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefaultType
-          If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.SearchView Then
+        Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefaultType
+          If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.SearchView Then
             If Me.DepositVATValue = CDec(0) Then
               Return False
             Else
@@ -79,7 +79,7 @@ Partial Public Class EventDelegateViewModel
   Public Overrides Property Discount As Decimal
     Get
       ' Design mode returns a fixed sample so the designer can render without a record or lookup.
-      If Core.ViewModels.Bootstrapper.IsDesignMode Then
+      If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
         Return CDec(1.0)
       Else
         ' Reads come from the stored record first, then from the lookup view model, and otherwise
@@ -149,12 +149,12 @@ Partial Public Class EventDelegateViewModel
   Public Overrides ReadOnly Property Discount_Visible As Boolean
     Get
       Select Case Me.UserCodeCheckVisibility("Discount")
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False
+        Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False
           Return False
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True
+        Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True
           Return True
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefaultType
-          If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.SearchView Then
+        Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefaultType
+          If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.SearchView Then
             If Me.Discount = CDec(0) Then
               Return False
             Else
@@ -208,7 +208,7 @@ Partial Public Class EventDelegateViewModel
   <CreateProperty(PropertyType.Decimal, EditorEnums.TextBoxEditor)>
   Public Overrides Property DiscountCodeAmt As Decimal
     Get
-      If Core.ViewModels.Bootstrapper.IsDesignMode Then
+      If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
         Return CDec(1.0)
       Else
         If Not (ItemModel Is Nothing) Then
@@ -268,12 +268,12 @@ Partial Public Class EventDelegateViewModel
   Public Overrides ReadOnly Property DiscountCodeAmt_Visible As Boolean
     Get
       Select Case Me.UserCodeCheckVisibility("DiscountCodeAmt")
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False
+        Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False
           Return False
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True
+        Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True
           Return True
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefaultType
-          If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.SearchView Then
+        Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefaultType
+          If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.SearchView Then
             If Me.DiscountCodeAmt = CDec(0) Then
               Return False
             Else
@@ -312,7 +312,7 @@ Partial Public Class EventDelegateViewModel
   Public Overrides Property DiscountCodeID As Guid?
     Get
       ' The design-mode sample ID is the default Guid.
-      If Core.ViewModels.Bootstrapper.IsDesignMode Then
+      If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
         Return Guid.Parse("00000000-0000-0000-0000-000000000000")
       Else
         If Not (ItemModel Is Nothing) Then
@@ -367,7 +367,7 @@ Partial Public Class EventDelegateViewModel
         ' With no discount codes available, the user is told to define one, and DiscountCodeID is
         ' left as it was. The notifications and PropertyModified below still run in this case.
         If AvailableDiscountCodeLK.Count = 0 Then
-          Core.ViewModels.BaseViewModel.DisplayMessage("Select " & DiscountCodeID_Label, "No 'Discount Codes' found. Please close this form and define at least one 'Discount Code' in order to select this option")
+          Tortenix.Core.ViewModels.BaseViewModel.DisplayMessage("Select " & DiscountCodeID_Label, "No 'Discount Codes' found. Please close this form and define at least one 'Discount Code' in order to select this option")
         Else
           ' Checking the box picks the first entry of AvailableDiscountCodeLK as the default
           ' selection.
@@ -408,12 +408,12 @@ Partial Public Class EventDelegateViewModel
   Public Overrides ReadOnly Property DiscountCodeID_Visible As Boolean
     Get
       Select Case Me.UserCodeCheckVisibility("DiscountCodeID")
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False
+        Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False
           Return False
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True
+        Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True
           Return True
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefaultType
-          If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.SearchView Then
+        Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefaultType
+          If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.SearchView Then
             ' In search view the field is hidden only when no discount code is set. Any Guid value
             ' shows it.
             If Me.DiscountCodeID Is Nothing Then
@@ -453,7 +453,7 @@ Partial Public Class EventDelegateViewModel
   Public Overrides Property DiscountDsc As String
     Get
       ' Sample text shown only in design mode.
-      If Core.ViewModels.Bootstrapper.IsDesignMode Then
+      If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
         Return "(DiscountDsc Value)"
       Else
         If Not (ItemModel Is Nothing) Then
@@ -512,12 +512,12 @@ Partial Public Class EventDelegateViewModel
   Public Overrides ReadOnly Property DiscountDsc_Visible As Boolean
     Get
       Select Case Me.UserCodeCheckVisibility("DiscountDsc")
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False
+        Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False
           Return False
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True
+        Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True
           Return True
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefaultType
-          If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.SearchView Then
+        Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefaultType
+          If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.SearchView Then
             ' Nothing compares equal to "" in VB, so a DiscountDsc of Nothing is hidden in search
             ' view just like an empty one.
             If Me.DiscountDsc = "" Then
@@ -555,7 +555,7 @@ Partial Public Class EventDelegateViewModel
   <Tortenix.Core.VSEditor("tblEventDelegate", "EventDelegate")>
   Public Property EventDelegate As Guid
     Get
-      If Core.ViewModels.Bootstrapper.IsDesignMode Then
+      If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
         Return Guid.Parse("00000000-0000-0000-0000-000000000000")
       Else
         If Not (ItemModel Is Nothing) Then
@@ -611,14 +611,14 @@ Partial Public Class EventDelegateViewModel
   Public ReadOnly Property EventDelegate_Visible As Boolean
     Get
       Select Case Me.UserCodeCheckVisibility("EventDelegate")
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False
+        Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False
           Return False
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True
+        Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True
           Return True
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefaultType
+        Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefaultType
           ' Both branches return True, so by default EventDelegate is visible in search and
           ' standard view alike. Only UserCodeCheckVisibility can hide it.
-          If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.SearchView Then
+          If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.SearchView Then
             Return True
           Else
             'Standard View
@@ -650,7 +650,7 @@ Partial Public Class EventDelegateViewModel
   <Tortenix.Core.VSEditor("tblEventDelegate", "EventID")>
   Public Property EventID As Guid
     Get
-      If Core.ViewModels.Bootstrapper.IsDesignMode Then
+      If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
         Return Guid.Parse("00000000-0000-0000-0000-000000000000")
       Else
         If Not (ItemModel Is Nothing) Then
@@ -708,14 +708,14 @@ Partial Public Class EventDelegateViewModel
   Public ReadOnly Property EventID_Visible As Boolean
     Get
       Select Case Me.UserCodeCheckVisibility("EventID")
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False
+        Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False
           Return False
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True
+        Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True
           Return True
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefaultType
+        Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefaultType
           ' EventID is visible by default in both views. UserCodeCheckVisibility alone can hide
           ' it.
-          If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.SearchView Then
+          If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.SearchView Then
             Return True
           Else
             'Standard View
@@ -750,7 +750,7 @@ Partial Public Class EventDelegateViewModel
   Public Overrides Property Experience As String
     Get
       ' Sample text shown only in design mode.
-      If Core.ViewModels.Bootstrapper.IsDesignMode Then
+      If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
         Return "(Experience Value)"
       Else
         If Not (ItemModel Is Nothing) Then
@@ -806,12 +806,12 @@ Partial Public Class EventDelegateViewModel
   Public Overrides ReadOnly Property Experience_Visible As Boolean
     Get
       Select Case Me.UserCodeCheckVisibility("Experience")
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False
+        Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False
           Return False
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True
+        Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True
           Return True
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefaultType
-          If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.SearchView Then
+        Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefaultType
+          If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.SearchView Then
             ' Both Nothing and "" hide Experience in search view, because VB treats them as equal
             ' here.
             If Me.Experience = "" Then
@@ -869,7 +869,7 @@ Partial Public Class EventDelegateViewModel
   <CreateProperty(PropertyType.Decimal, EditorEnums.TextBoxEditor)>
   Public Overrides Property Fee As Decimal
     Get
-      If Core.ViewModels.Bootstrapper.IsDesignMode Then
+      If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
         Return CDec(1.0)
       Else
         If Not (ItemModel Is Nothing) Then
@@ -926,12 +926,12 @@ Partial Public Class EventDelegateViewModel
   Public Overrides ReadOnly Property Fee_Visible As Boolean
     Get
       Select Case Me.UserCodeCheckVisibility("Fee")
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False
+        Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False
           Return False
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True
+        Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True
           Return True
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefaultType
-          If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.SearchView Then
+        Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefaultType
+          If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.SearchView Then
             If Me.Fee = CDec(0) Then
               Return False
             Else

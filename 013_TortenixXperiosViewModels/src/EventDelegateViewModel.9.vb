@@ -39,7 +39,7 @@ Partial Public Class EventDelegateViewModel
             ' "OrderNo" is used, with "Order No" passed as its default. The NameOf key changes
             ' if the property is renamed, which would detach any user override keyed on the
             ' old name.
-            If Not Me.UserGetLabelDsc(NameOf(InvoiceTransID_OrderNo), lbl) Then lbl = Client.XperiosLanguage.GetLanguageString("OrderNo", "Order No")
+            If Not Me.UserGetLabelDsc(NameOf(InvoiceTransID_OrderNo), lbl) Then lbl = XperiosLanguage.GetLanguageString("OrderNo", "Order No")
             Return lbl
         End Get
     End Property
@@ -84,7 +84,7 @@ Partial Public Class EventDelegateViewModel
     Public ReadOnly Property InvoiceTransID_InvoiceHeading_Label As String
         Get
             Dim lbl As String = ""
-            If Not Me.UserGetLabelDsc(NameOf(InvoiceTransID_InvoiceHeading), lbl) Then lbl = Client.XperiosLanguage.GetLanguageString("InvoiceHeading", "Invoice Heading")
+            If Not Me.UserGetLabelDsc(NameOf(InvoiceTransID_InvoiceHeading), lbl) Then lbl = XperiosLanguage.GetLanguageString("InvoiceHeading", "Invoice Heading")
             Return lbl
         End Get
     End Property
@@ -124,7 +124,7 @@ Partial Public Class EventDelegateViewModel
     Public ReadOnly Property InvoiceTransID_AcademicYear_Label As String
         Get
             Dim lbl As String = ""
-            If Not Me.UserGetLabelDsc(NameOf(InvoiceTransID_AcademicYear), lbl) Then lbl = Client.XperiosLanguage.GetLanguageString("AcademicYear", "Academic Year")
+            If Not Me.UserGetLabelDsc(NameOf(InvoiceTransID_AcademicYear), lbl) Then lbl = XperiosLanguage.GetLanguageString("AcademicYear", "Academic Year")
             Return lbl
         End Get
     End Property
@@ -165,7 +165,7 @@ Partial Public Class EventDelegateViewModel
     Public ReadOnly Property InvoiceTransID_AcademicYearTerm_Label As String
         Get
             Dim lbl As String = ""
-            If Not Me.UserGetLabelDsc(NameOf(InvoiceTransID_AcademicYearTerm), lbl) Then lbl = Client.XperiosLanguage.GetLanguageString("AcademicYearTerm", "Academic Year Term")
+            If Not Me.UserGetLabelDsc(NameOf(InvoiceTransID_AcademicYearTerm), lbl) Then lbl = XperiosLanguage.GetLanguageString("AcademicYearTerm", "Academic Year Term")
             Return lbl
         End Get
     End Property
@@ -230,7 +230,7 @@ Partial Public Class EventDelegateViewModel
     Public ReadOnly Property InvoiceTransID_InvoiceType_Label As String
         Get
             Dim lbl As String = ""
-            If Not Me.UserGetLabelDsc(NameOf(InvoiceTransID_InvoiceType), lbl) Then lbl = Client.XperiosLanguage.GetLanguageString("InvoiceType", "Invoice Type")
+            If Not Me.UserGetLabelDsc(NameOf(InvoiceTransID_InvoiceType), lbl) Then lbl = XperiosLanguage.GetLanguageString("InvoiceType", "Invoice Type")
             Return lbl
         End Get
     End Property
@@ -353,7 +353,7 @@ Partial Public Class EventDelegateViewModel
     Public ReadOnly Property InvoiceTransID_PaymentSchedule_Label As String
         Get
             Dim lbl As String = ""
-            If Not Me.UserGetLabelDsc(NameOf(InvoiceTransID_PaymentSchedule), lbl) Then lbl = Client.XperiosLanguage.GetLanguageString("PaymentSchedule", "Payment Schedule")
+            If Not Me.UserGetLabelDsc(NameOf(InvoiceTransID_PaymentSchedule), lbl) Then lbl = XperiosLanguage.GetLanguageString("PaymentSchedule", "Payment Schedule")
             Return lbl
         End Get
     End Property
@@ -394,7 +394,7 @@ Partial Public Class EventDelegateViewModel
     Public ReadOnly Property InvoiceTransID_CreatedBy_Label As String
         Get
             Dim lbl As String = ""
-            If Not Me.UserGetLabelDsc(NameOf(InvoiceTransID_CreatedBy), lbl) Then lbl = Client.XperiosLanguage.GetLanguageString("CreatedBy", "Created By")
+            If Not Me.UserGetLabelDsc(NameOf(InvoiceTransID_CreatedBy), lbl) Then lbl = XperiosLanguage.GetLanguageString("CreatedBy", "Created By")
             Return lbl
         End Get
     End Property
@@ -433,7 +433,7 @@ Partial Public Class EventDelegateViewModel
     Public ReadOnly Property InvoiceTransID_Tags_Label As String
         Get
             Dim lbl As String = ""
-            If Not Me.UserGetLabelDsc(NameOf(InvoiceTransID_Tags), lbl) Then lbl = Client.XperiosLanguage.GetLanguageString("Tags", "Tags")
+            If Not Me.UserGetLabelDsc(NameOf(InvoiceTransID_Tags), lbl) Then lbl = XperiosLanguage.GetLanguageString("Tags", "Tags")
             Return lbl
         End Get
     End Property
@@ -490,7 +490,7 @@ Partial Public Class EventDelegateViewModel
     Public ReadOnly Property InvoiceTransID_ExportedDate_Label As String
         Get
             Dim lbl As String = ""
-            If Not Me.UserGetLabelDsc(NameOf(InvoiceTransID_ExportedDate), lbl) Then lbl = Client.XperiosLanguage.GetLanguageString("ExportedDate", "Exported Date")
+            If Not Me.UserGetLabelDsc(NameOf(InvoiceTransID_ExportedDate), lbl) Then lbl = XperiosLanguage.GetLanguageString("ExportedDate", "Exported Date")
             Return lbl
         End Get
     End Property
@@ -572,7 +572,7 @@ Partial Public Class EventDelegateViewModel
     Public ReadOnly Property DepositInvoiceTransID_TransNo_Label As String
         Get
             Dim lbl As String = ""
-            If Not Me.UserGetLabelDsc(NameOf(DepositInvoiceTransID_TransNo), lbl) Then lbl = Client.XperiosLanguage.GetLanguageString("TransNo", "Trans No")
+            If Not Me.UserGetLabelDsc(NameOf(DepositInvoiceTransID_TransNo), lbl) Then lbl = XperiosLanguage.GetLanguageString("TransNo", "Trans No")
             Return lbl
         End Get
     End Property
@@ -627,7 +627,7 @@ Partial Public Class EventDelegateViewModel
     Public ReadOnly Property DepositInvoiceTransID_TransDate_Label As String
         Get
             Dim lbl As String = ""
-            If Not Me.UserGetLabelDsc(NameOf(DepositInvoiceTransID_TransDate), lbl) Then lbl = Client.XperiosLanguage.GetLanguageString("TransDate", "Trans Date")
+            If Not Me.UserGetLabelDsc(NameOf(DepositInvoiceTransID_TransDate), lbl) Then lbl = XperiosLanguage.GetLanguageString("TransDate", "Trans Date")
             Return lbl
         End Get
     End Property
@@ -669,7 +669,7 @@ Partial Public Class EventDelegateViewModel
     Public ReadOnly Property DepositInvoiceTransID_Debtor_Label As String
         Get
             Dim lbl As String = ""
-            If Not Me.UserGetLabelDsc(NameOf(DepositInvoiceTransID_Debtor), lbl) Then lbl = Client.XperiosLanguage.GetLanguageString("Debtor", "Debtor")
+            If Not Me.UserGetLabelDsc(NameOf(DepositInvoiceTransID_Debtor), lbl) Then lbl = XperiosLanguage.GetLanguageString("Debtor", "Debtor")
             Return lbl
         End Get
     End Property
@@ -720,7 +720,7 @@ Partial Public Class EventDelegateViewModel
     Public ReadOnly Property DepositInvoiceTransID_TransValue_Label As String
         Get
             Dim lbl As String = ""
-            If Not Me.UserGetLabelDsc(NameOf(DepositInvoiceTransID_TransValue), lbl) Then lbl = Client.XperiosLanguage.GetLanguageString("TransValue", "Trans Value")
+            If Not Me.UserGetLabelDsc(NameOf(DepositInvoiceTransID_TransValue), lbl) Then lbl = XperiosLanguage.GetLanguageString("TransValue", "Trans Value")
             Return lbl
         End Get
     End Property
@@ -771,7 +771,7 @@ Partial Public Class EventDelegateViewModel
     Public ReadOnly Property DepositInvoiceTransID_PaidValue_Label As String
         Get
             Dim lbl As String = ""
-            If Not Me.UserGetLabelDsc(NameOf(DepositInvoiceTransID_PaidValue), lbl) Then lbl = Client.XperiosLanguage.GetLanguageString("PaidValue", "Paid Value")
+            If Not Me.UserGetLabelDsc(NameOf(DepositInvoiceTransID_PaidValue), lbl) Then lbl = XperiosLanguage.GetLanguageString("PaidValue", "Paid Value")
             Return lbl
         End Get
     End Property
@@ -835,7 +835,7 @@ Partial Public Class EventDelegateViewModel
     Public ReadOnly Property DepositInvoiceTransID_Status_Label As String
         Get
             Dim lbl As String = ""
-            If Not Me.UserGetLabelDsc(NameOf(DepositInvoiceTransID_Status), lbl) Then lbl = Client.XperiosLanguage.GetLanguageString("Status", "Status")
+            If Not Me.UserGetLabelDsc(NameOf(DepositInvoiceTransID_Status), lbl) Then lbl = XperiosLanguage.GetLanguageString("Status", "Status")
             Return lbl
         End Get
     End Property

@@ -147,13 +147,13 @@ Public Class EventExtra_SelectAvailabilityViewModel
     Public ReadOnly Property Capacity_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility(NameOf(Me.Capacity))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Ignore
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Ignore
 
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Read Then
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Read Then
                         ' A capacity of 0 is hidden in read mode. With no ItemModel the getter
                         ' returns 0, so the field is hidden then too.
                         If Capacity = 0 Then Return False Else Return True
@@ -206,13 +206,13 @@ Public Class EventExtra_SelectAvailabilityViewModel
     Public ReadOnly Property EventExtra_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility(NameOf(Me.EventExtra))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Ignore
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Ignore
 
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Read Then
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Read Then
                         ' In the Ignore case EventExtra is shown in both read and edit modes.
                         Return True
                     Else
@@ -290,13 +290,13 @@ Public Class EventExtra_SelectAvailabilityViewModel
     Public ReadOnly Property ExtraCount_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility(NameOf(Me.ExtraCount))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Ignore
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Ignore
 
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Read Then
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Read Then
                         ' ExtraCount is nullable, so with no value the comparison yields
                         ' Nothing, the condition is false, and the field stays visible.
                         If ExtraCount = 0 Then Return False Else Return True

@@ -65,7 +65,7 @@ Partial Public Class EventViewModel
             Dim r As String = ""
             ' r is replaced only when the user lookup reports failure, so on success whatever that
             ' call left in r is returned.
-            If Me.UserGetLabelDsc("ServiceType_RequestAdditionalContactsIfAdult", r) = False Then r = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("RequestAdditionalContactsIfAdult", "Request Additional Contacts If Adult")
+            If Me.UserGetLabelDsc("ServiceType_RequestAdditionalContactsIfAdult", r) = False Then r = XperiosLanguage.GetLanguageString("RequestAdditionalContactsIfAdult", "Request Additional Contacts If Adult")
             Return r
         End Get
     End Property
@@ -141,7 +141,7 @@ Partial Public Class EventViewModel
     Public ReadOnly Property ServiceType_MultiActivityDiscountType_Label As String
         Get
             Dim r As String = ""
-            If Me.UserGetLabelDsc("ServiceType_MultiActivityDiscountType", r) = False Then r = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("MultiActivityDiscountType", "Multi Activity Discount Type")
+            If Me.UserGetLabelDsc("ServiceType_MultiActivityDiscountType", r) = False Then r = XperiosLanguage.GetLanguageString("MultiActivityDiscountType", "Multi Activity Discount Type")
             Return r
         End Get
     End Property
@@ -255,7 +255,7 @@ Partial Public Class EventViewModel
     Public ReadOnly Property ServiceType_MultiActivityDiscountValue_Label As String
         Get
             Dim r As String = ""
-            If Me.UserGetLabelDsc("ServiceType_MultiActivityDiscountValue", r) = False Then r = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("MultiActivityDiscountValue", "Multi Activity Discount Value")
+            If Me.UserGetLabelDsc("ServiceType_MultiActivityDiscountValue", r) = False Then r = XperiosLanguage.GetLanguageString("MultiActivityDiscountValue", "Multi Activity Discount Value")
             Return r
         End Get
     End Property
@@ -312,7 +312,7 @@ Partial Public Class EventViewModel
     Public ReadOnly Property ServiceType_MultiActivityAdultDiscount_Label As String
         Get
             Dim r As String = ""
-            If Me.UserGetLabelDsc("ServiceType_MultiActivityAdultDiscount", r) = False Then r = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("MultiActivityAdultDiscount", "Multi Activity Adult Discount")
+            If Me.UserGetLabelDsc("ServiceType_MultiActivityAdultDiscount", r) = False Then r = XperiosLanguage.GetLanguageString("MultiActivityAdultDiscount", "Multi Activity Adult Discount")
             Return r
         End Get
     End Property
@@ -357,7 +357,7 @@ Partial Public Class EventViewModel
     Public ReadOnly Property ServiceType_MultiActivityDiscountMaxNo_Label As String
         Get
             Dim r As String = ""
-            If Me.UserGetLabelDsc("ServiceType_MultiActivityDiscountMaxNo", r) = False Then r = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("MultiActivityDiscountMaxNo", "Multi Activity Discount Max No")
+            If Me.UserGetLabelDsc("ServiceType_MultiActivityDiscountMaxNo", r) = False Then r = XperiosLanguage.GetLanguageString("MultiActivityDiscountMaxNo", "Multi Activity Discount Max No")
             Return r
         End Get
     End Property
@@ -403,7 +403,7 @@ Partial Public Class EventViewModel
     Public ReadOnly Property ServiceType_SendWithdrawalEmail_Label As String
         Get
             Dim r As String = ""
-            If Me.UserGetLabelDsc("ServiceType_SendWithdrawalEmail", r) = False Then r = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("SendWithdrawalEmail", "Send Withdrawal Email")
+            If Me.UserGetLabelDsc("ServiceType_SendWithdrawalEmail", r) = False Then r = XperiosLanguage.GetLanguageString("SendWithdrawalEmail", "Send Withdrawal Email")
             Return r
         End Get
     End Property
@@ -447,7 +447,7 @@ Partial Public Class EventViewModel
     Public ReadOnly Property ServiceType_SendTransferEmail_Label As String
         Get
             Dim r As String = ""
-            If Me.UserGetLabelDsc("ServiceType_SendTransferEmail", r) = False Then r = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("SendTransferEmail", "Send Transfer Email")
+            If Me.UserGetLabelDsc("ServiceType_SendTransferEmail", r) = False Then r = XperiosLanguage.GetLanguageString("SendTransferEmail", "Send Transfer Email")
             Return r
         End Get
     End Property
@@ -490,7 +490,7 @@ Partial Public Class EventViewModel
     Public ReadOnly Property ServiceType_SendNextLessonEmail_Label As String
         Get
             Dim r As String = ""
-            If Me.UserGetLabelDsc("ServiceType_SendNextLessonEmail", r) = False Then r = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("SendNextLessonEmail", "Send Next Lesson Email")
+            If Me.UserGetLabelDsc("ServiceType_SendNextLessonEmail", r) = False Then r = XperiosLanguage.GetLanguageString("SendNextLessonEmail", "Send Next Lesson Email")
             Return r
         End Get
     End Property
@@ -533,7 +533,7 @@ Partial Public Class EventViewModel
     Public ReadOnly Property ServiceType_SendWithdrawalAndTransferToTeacherEmail_Label As String
         Get
             Dim r As String = ""
-            If Me.UserGetLabelDsc("ServiceType_SendWithdrawalAndTransferToTeacherEmail", r) = False Then r = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("SendWithdrawalAndTransferToTeacherEmail", "Send Withdrawal And Transfer To Teacher Email")
+            If Me.UserGetLabelDsc("ServiceType_SendWithdrawalAndTransferToTeacherEmail", r) = False Then r = XperiosLanguage.GetLanguageString("SendWithdrawalAndTransferToTeacherEmail", "Send Withdrawal And Transfer To Teacher Email")
             Return r
         End Get
     End Property
@@ -575,7 +575,7 @@ Partial Public Class EventViewModel
     Public ReadOnly Property ServiceType_SendResourceAssignedEmail_Label As String
         Get
             Dim r As String = ""
-            If Me.UserGetLabelDsc("ServiceType_SendResourceAssignedEmail", r) = False Then r = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("SendResourceAssignedEmail", "Send Resource Assigned Email")
+            If Me.UserGetLabelDsc("ServiceType_SendResourceAssignedEmail", r) = False Then r = XperiosLanguage.GetLanguageString("SendResourceAssignedEmail", "Send Resource Assigned Email")
             Return r
         End Get
     End Property
@@ -619,7 +619,7 @@ Partial Public Class EventViewModel
     Public ReadOnly Property ServiceType_ResourceServiceType_Label As String
         Get
             Dim r As String = ""
-            If Me.UserGetLabelDsc("ServiceType_ResourceServiceType", r) = False Then r = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ResourceServiceType", "Resource Service Type")
+            If Me.UserGetLabelDsc("ServiceType_ResourceServiceType", r) = False Then r = XperiosLanguage.GetLanguageString("ResourceServiceType", "Resource Service Type")
             Return r
         End Get
     End Property
@@ -664,7 +664,7 @@ Partial Public Class EventViewModel
     Public ReadOnly Property ServiceType_AssignmentInfo_Label As String
         Get
             Dim r As String = ""
-            If Me.UserGetLabelDsc("ServiceType_AssignmentInfo", r) = False Then r = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("AssignmentInfo", "Assignment Info")
+            If Me.UserGetLabelDsc("ServiceType_AssignmentInfo", r) = False Then r = XperiosLanguage.GetLanguageString("AssignmentInfo", "Assignment Info")
             Return r
         End Get
     End Property
@@ -708,7 +708,7 @@ Partial Public Class EventViewModel
     Public ReadOnly Property ServiceType_ApplicationText_Label As String
         Get
             Dim r As String = ""
-            If Me.UserGetLabelDsc("ServiceType_ApplicationText", r) = False Then r = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ApplicationText", "Application Text")
+            If Me.UserGetLabelDsc("ServiceType_ApplicationText", r) = False Then r = XperiosLanguage.GetLanguageString("ApplicationText", "Application Text")
             Return r
         End Get
     End Property
@@ -752,7 +752,7 @@ Partial Public Class EventViewModel
     Public ReadOnly Property ServiceType_AcceptedText_Label As String
         Get
             Dim r As String = ""
-            If Me.UserGetLabelDsc("ServiceType_AcceptedText", r) = False Then r = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("AcceptedText", "Accepted Text")
+            If Me.UserGetLabelDsc("ServiceType_AcceptedText", r) = False Then r = XperiosLanguage.GetLanguageString("AcceptedText", "Accepted Text")
             Return r
         End Get
     End Property
@@ -796,7 +796,7 @@ Partial Public Class EventViewModel
     Public ReadOnly Property ServiceType_OfferAcceptanceInfo_Label As String
         Get
             Dim r As String = ""
-            If Me.UserGetLabelDsc("ServiceType_OfferAcceptanceInfo", r) = False Then r = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("OfferAcceptanceInfo", "Offer Acceptance Info")
+            If Me.UserGetLabelDsc("ServiceType_OfferAcceptanceInfo", r) = False Then r = XperiosLanguage.GetLanguageString("OfferAcceptanceInfo", "Offer Acceptance Info")
             Return r
         End Get
     End Property
@@ -840,7 +840,7 @@ Partial Public Class EventViewModel
     Public ReadOnly Property ServiceType_WithdrawalEmailText_Label As String
         Get
             Dim r As String = ""
-            If Me.UserGetLabelDsc("ServiceType_WithdrawalEmailText", r) = False Then r = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("WithdrawalEmailText", "Withdrawal Email Text")
+            If Me.UserGetLabelDsc("ServiceType_WithdrawalEmailText", r) = False Then r = XperiosLanguage.GetLanguageString("WithdrawalEmailText", "Withdrawal Email Text")
             Return r
         End Get
     End Property
@@ -883,7 +883,7 @@ Partial Public Class EventViewModel
     Public ReadOnly Property ServiceType_DirectPurchase_Label As String
         Get
             Dim r As String = ""
-            If Me.UserGetLabelDsc("ServiceType_DirectPurchase", r) = False Then r = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("DirectPurchase", "Direct Purchase")
+            If Me.UserGetLabelDsc("ServiceType_DirectPurchase", r) = False Then r = XperiosLanguage.GetLanguageString("DirectPurchase", "Direct Purchase")
             Return r
         End Get
     End Property
@@ -929,7 +929,7 @@ Partial Public Class EventViewModel
     Public ReadOnly Property ServiceType_UseOfferProcess_Label As String
         Get
             Dim r As String = ""
-            If Me.UserGetLabelDsc("ServiceType_UseOfferProcess", r) = False Then r = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("UseOfferProcess", "Use Offer Process")
+            If Me.UserGetLabelDsc("ServiceType_UseOfferProcess", r) = False Then r = XperiosLanguage.GetLanguageString("UseOfferProcess", "Use Offer Process")
             Return r
         End Get
     End Property

@@ -17,7 +17,7 @@ Partial Public Class EventViewModel
                 Case CheckVisibilityEnum.Show : Return True
                 Case CheckVisibilityEnum.Hide : Return False
                 Case CheckVisibilityEnum.Notspecified
-                    If ViewMode = DataProxy.ViewMode.SinglePage Then
+                    If ViewMode = TortenixCoreEnums.ViewMode.SinglePage Then
                         ' VB string equality treats Nothing and "" as equal, so this hides the
                         ' field whether the column is blank or holds no value at all.
                         If ServiceType_TermsAndConditions = "" Then
@@ -69,7 +69,7 @@ Partial Public Class EventViewModel
                 Case CheckVisibilityEnum.Show : Return True
                 Case CheckVisibilityEnum.Hide : Return False
                 Case CheckVisibilityEnum.Notspecified
-                    If ViewMode = DataProxy.ViewMode.SinglePage Then
+                    If ViewMode = TortenixCoreEnums.ViewMode.SinglePage Then
                         ' A Nothing result from the lookup compares equal to "" here, so it hides
                         ' the field too.
                         If ServiceType_FromEmail = "" Then
@@ -114,7 +114,7 @@ Partial Public Class EventViewModel
                 Case CheckVisibilityEnum.Show : Return True
                 Case CheckVisibilityEnum.Hide : Return False
                 Case CheckVisibilityEnum.Notspecified
-                    If ViewMode = DataProxy.ViewMode.SinglePage Then
+                    If ViewMode = TortenixCoreEnums.ViewMode.SinglePage Then
                         If ServiceType_ReplyEmail = "" Then
                             Return False
                         Else
@@ -158,7 +158,7 @@ Partial Public Class EventViewModel
                 Case CheckVisibilityEnum.Show : Return True
                 Case CheckVisibilityEnum.Hide : Return False
                 Case CheckVisibilityEnum.Notspecified
-                    If ViewMode = DataProxy.ViewMode.SinglePage Then
+                    If ViewMode = TortenixCoreEnums.ViewMode.SinglePage Then
                         If ServiceType_EnquiryTelNo = "" Then
                             Return False
                         Else
@@ -202,7 +202,7 @@ Partial Public Class EventViewModel
                 Case CheckVisibilityEnum.Show : Return True
                 Case CheckVisibilityEnum.Hide : Return False
                 Case CheckVisibilityEnum.Notspecified
-                    If ViewMode = DataProxy.ViewMode.SinglePage Then
+                    If ViewMode = TortenixCoreEnums.ViewMode.SinglePage Then
                         Return True
                     Else
                         Return True
@@ -242,7 +242,7 @@ Partial Public Class EventViewModel
                 Case CheckVisibilityEnum.Show : Return True
                 Case CheckVisibilityEnum.Hide : Return False
                 Case CheckVisibilityEnum.Notspecified
-                    If ViewMode = DataProxy.ViewMode.SinglePage Then
+                    If ViewMode = TortenixCoreEnums.ViewMode.SinglePage Then
                         Return True
                     Else
                         Return True
@@ -280,7 +280,7 @@ Partial Public Class EventViewModel
                 Case CheckVisibilityEnum.Show : Return True
                 Case CheckVisibilityEnum.Hide : Return False
                 Case CheckVisibilityEnum.Notspecified
-                    If ViewMode = DataProxy.ViewMode.SinglePage Then
+                    If ViewMode = TortenixCoreEnums.ViewMode.SinglePage Then
                         If ServiceType_OfferOpenPeriodText = "" Then
                             Return False
                         Else
@@ -324,7 +324,7 @@ Partial Public Class EventViewModel
                 Case CheckVisibilityEnum.Show : Return True
                 Case CheckVisibilityEnum.Hide : Return False
                 Case CheckVisibilityEnum.Notspecified
-                    If ViewMode = DataProxy.ViewMode.SinglePage Then
+                    If ViewMode = TortenixCoreEnums.ViewMode.SinglePage Then
                         Return True
                     Else
                         Return True
@@ -363,7 +363,7 @@ Partial Public Class EventViewModel
                 Case CheckVisibilityEnum.Show : Return True
                 Case CheckVisibilityEnum.Hide : Return False
                 Case CheckVisibilityEnum.Notspecified
-                    If ViewMode = DataProxy.ViewMode.SinglePage Then
+                    If ViewMode = TortenixCoreEnums.ViewMode.SinglePage Then
                         Return True
                     Else
                         Return True
@@ -401,7 +401,7 @@ Partial Public Class EventViewModel
                 Case CheckVisibilityEnum.Show : Return True
                 Case CheckVisibilityEnum.Hide : Return False
                 Case CheckVisibilityEnum.Notspecified
-                    If ViewMode = DataProxy.ViewMode.SinglePage Then
+                    If ViewMode = TortenixCoreEnums.ViewMode.SinglePage Then
                         If ServiceType_InviteOpenPeriodText = "" Then
                             Return False
                         Else
@@ -445,7 +445,7 @@ Partial Public Class EventViewModel
                 Case CheckVisibilityEnum.Show : Return True
                 Case CheckVisibilityEnum.Hide : Return False
                 Case CheckVisibilityEnum.Notspecified
-                    If ViewMode = DataProxy.ViewMode.SinglePage Then
+                    If ViewMode = TortenixCoreEnums.ViewMode.SinglePage Then
                         Return True
                     Else
                         Return True
@@ -486,7 +486,7 @@ Partial Public Class EventViewModel
                 Case CheckVisibilityEnum.Show : Return True
                 Case CheckVisibilityEnum.Hide : Return False
                 Case CheckVisibilityEnum.Notspecified
-                    If ViewMode = DataProxy.ViewMode.SinglePage Then
+                    If ViewMode = TortenixCoreEnums.ViewMode.SinglePage Then
                         If ServiceType_Manager Is Nothing Then
                             Return False
                         Else
@@ -530,7 +530,7 @@ Partial Public Class EventViewModel
                 Case CheckVisibilityEnum.Show : Return True
                 Case CheckVisibilityEnum.Hide : Return False
                 Case CheckVisibilityEnum.Notspecified
-                    If ViewMode = DataProxy.ViewMode.SinglePage Then
+                    If ViewMode = TortenixCoreEnums.ViewMode.SinglePage Then
                         If ServiceType_AssistantManager Is Nothing Then
                             Return False
                         Else
@@ -589,7 +589,7 @@ Partial Public Class EventViewModel
                 Case CheckVisibilityEnum.Show : Return True
                 Case CheckVisibilityEnum.Hide : Return False
                 Case CheckVisibilityEnum.Notspecified
-                    If ViewMode = DataProxy.ViewMode.SinglePage Then
+                    If ViewMode = TortenixCoreEnums.ViewMode.SinglePage Then
                         ' Code 0 counts as empty here. So in single-page view, a booking type of
                         ' 0, which formats as "Individual", is hidden unless the hook returns
                         ' Show.
@@ -682,7 +682,7 @@ Partial Public Class EventViewModel
                 Case CheckVisibilityEnum.Show : Return True
                 Case CheckVisibilityEnum.Hide : Return False
                 Case CheckVisibilityEnum.Notspecified
-                    If ViewMode = DataProxy.ViewMode.SinglePage Then
+                    If ViewMode = TortenixCoreEnums.ViewMode.SinglePage Then
                         If ServiceType_DelegateType1 = "" Then
                             Return False
                         Else
@@ -726,7 +726,7 @@ Partial Public Class EventViewModel
                 Case CheckVisibilityEnum.Show : Return True
                 Case CheckVisibilityEnum.Hide : Return False
                 Case CheckVisibilityEnum.Notspecified
-                    If ViewMode = DataProxy.ViewMode.SinglePage Then
+                    If ViewMode = TortenixCoreEnums.ViewMode.SinglePage Then
                         If ServiceType_DelegateType2 = "" Then
                             Return False
                         Else
@@ -769,7 +769,7 @@ Partial Public Class EventViewModel
                 Case CheckVisibilityEnum.Show : Return True
                 Case CheckVisibilityEnum.Hide : Return False
                 Case CheckVisibilityEnum.Notspecified
-                    If ViewMode = DataProxy.ViewMode.SinglePage Then
+                    If ViewMode = TortenixCoreEnums.ViewMode.SinglePage Then
                         If ServiceType_DelegateType3 = "" Then
                             Return False
                         Else
@@ -812,7 +812,7 @@ Partial Public Class EventViewModel
                 Case CheckVisibilityEnum.Show : Return True
                 Case CheckVisibilityEnum.Hide : Return False
                 Case CheckVisibilityEnum.Notspecified
-                    If ViewMode = DataProxy.ViewMode.SinglePage Then
+                    If ViewMode = TortenixCoreEnums.ViewMode.SinglePage Then
                         If ServiceType_DelegateType4 = "" Then
                             Return False
                         Else
@@ -856,7 +856,7 @@ Partial Public Class EventViewModel
                 Case CheckVisibilityEnum.Show : Return True
                 Case CheckVisibilityEnum.Hide : Return False
                 Case CheckVisibilityEnum.Notspecified
-                    If ViewMode = DataProxy.ViewMode.SinglePage Then
+                    If ViewMode = TortenixCoreEnums.ViewMode.SinglePage Then
                         Return True
                     Else
                         Return True

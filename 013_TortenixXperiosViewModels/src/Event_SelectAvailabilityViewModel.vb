@@ -113,11 +113,11 @@ Partial Public Class Event_SelectAvailabilityViewModel
             ' A forced setting wins over the mode check. Any result other than the three
             ' handled values hides the field.
             Select Case Me.UserCodeCheckVisibility("ActiveDelegateCount")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.ForceInvisible : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.ForceVisible : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseCodeCheck
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.ForceInvisible : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.ForceVisible : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseCodeCheck
                     Select Case ViewMode
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
                             ' Me.ActiveDelegateCount is nullable, so when it is Nothing this
                             ' comparison gives Nothing and the If takes the Else branch. A
                             ' missing count is therefore shown in View mode; only an explicit
@@ -191,11 +191,11 @@ Partial Public Class Event_SelectAvailabilityViewModel
         Get
             Dim result As Boolean
             Select Case Me.UserCodeCheckVisibility("Capacity")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.ForceInvisible : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.ForceVisible : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseCodeCheck
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.ForceInvisible : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.ForceVisible : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseCodeCheck
                     Select Case ViewMode
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
                             ' A capacity of 0 hides the field only in View mode; every other
                             ' mode shows it so it can be edited.
                             If Me.Capacity = 0 Then
@@ -261,13 +261,13 @@ Partial Public Class Event_SelectAvailabilityViewModel
     Public ReadOnly Property EventID_Visible() As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("EventID")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.ForceInvisible : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.ForceVisible : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.ForceInvisible : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.ForceVisible : Return True
                 ' Under the code check, EventID is visible in every view mode. Only a forced
                 ' setting or an unhandled result hides it.
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseCodeCheck
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseCodeCheck
                     Select Case ViewMode
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
                             Return True
                         Case Else
                             Return True
@@ -328,13 +328,13 @@ Partial Public Class Event_SelectAvailabilityViewModel
     Public ReadOnly Property OverCapacityOption_Visible() As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("OverCapacityOption")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.ForceInvisible : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.ForceVisible : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.ForceInvisible : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.ForceVisible : Return True
                 ' Under the code check this field is visible in every view mode, including
                 ' View, whatever its value is.
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseCodeCheck
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseCodeCheck
                     Select Case ViewMode
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
                             Return True
                         Case Else
                             Return True
@@ -396,11 +396,11 @@ Partial Public Class Event_SelectAvailabilityViewModel
         Get
             Dim result As Boolean
             Select Case Me.UserCodeCheckVisibility("Threshold")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.ForceInvisible : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.ForceVisible : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseCodeCheck
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.ForceInvisible : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.ForceVisible : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseCodeCheck
                     Select Case ViewMode
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
                             If Me.Threshold = 0 Then
                                 result = False
                             Else
@@ -488,11 +488,11 @@ Partial Public Class Event_SelectAvailabilityViewModel
         Get
             Dim result As Boolean
             Select Case Me.UserCodeCheckVisibility("WaitingDelegateCount")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.ForceInvisible : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.ForceVisible : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseCodeCheck
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.ForceInvisible : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.ForceVisible : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseCodeCheck
                     Select Case ViewMode
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
                             ' WaitingDelegateCount is nullable, so Nothing = 0 gives Nothing
                             ' and falls to the Else branch. A missing count stays visible in
                             ' View mode; only an explicit 0 hides it.

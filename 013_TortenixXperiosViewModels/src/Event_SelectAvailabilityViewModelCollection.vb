@@ -78,7 +78,7 @@ Public Class Event_SelectAvailabilityViewModelCollection
     End If
     ' This runs even when the reply failed, so the current record is reset to the first item of
     ' whatever the list holds.
-    Me.RefreshCollectionList(Tortenix.Core.DataEnums.SetCurrentRecordEnum.FirstRecord)
+    Me.RefreshCollectionList(Tortenix.Xperios.Core.DataEnums.SetCurrentRecordEnum.FirstRecord)
 
   End Function
 

@@ -41,7 +41,7 @@ Public Class Event_SelectOnLineAvailabilityViewModel
             ' Design mode returns fixed sample values so a designer can render the field without a
             ' model. Every value getter follows the same order: design mode, then the model, then
             ' an empty result.
-            If Global.Tortenix.Xperios.ViewModels.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return New Nullable(Of Guid)(Guid.Parse("00000000-0000-0000-0000-000000000000"))
             ElseIf ItemModel IsNot Nothing Then
                 If ItemModel.ActivityLevel.HasValue Then
@@ -160,7 +160,7 @@ Public Class Event_SelectOnLineAvailabilityViewModel
     <VSEditor("tblEvent", "ActivitySection")>
     Public Property ActivitySection As Nullable(Of Guid)
         Get
-            If Global.Tortenix.Xperios.ViewModels.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return New Nullable(Of Guid)(Guid.Parse("00000000-0000-0000-0000-000000000000"))
             ElseIf ItemModel IsNot Nothing Then
                 If ItemModel.ActivitySection.HasValue Then
@@ -258,7 +258,7 @@ Public Class Event_SelectOnLineAvailabilityViewModel
     <VSEditor("tblEvent", "AgeFrom")>
     Public Property AgeFrom As Byte
         Get
-            If Global.Tortenix.Xperios.ViewModels.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return 1
             ElseIf ItemModel IsNot Nothing Then
                 Return ItemModel.AgeFrom
@@ -331,7 +331,7 @@ Public Class Event_SelectOnLineAvailabilityViewModel
     <VSEditor("tblEvent", "AgeTo")>
     Public Property AgeTo As Byte
         Get
-            If Global.Tortenix.Xperios.ViewModels.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return 1
             ElseIf ItemModel IsNot Nothing Then
                 Return ItemModel.AgeTo
@@ -400,7 +400,7 @@ Public Class Event_SelectOnLineAvailabilityViewModel
     <VSEditor("tblEvent", "Audience", MaxLength:=10000)>
     Public Property Audience As String
         Get
-            If Global.Tortenix.Xperios.ViewModels.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "(Audience Value)"
             ElseIf ItemModel IsNot Nothing Then
                 Return ItemModel.Audience
@@ -478,7 +478,7 @@ Public Class Event_SelectOnLineAvailabilityViewModel
     <VSEditor("tblContact", "ContactName", MaxLength:=100)>
     Public Property ContactName As String
         Get
-            If Global.Tortenix.Xperios.ViewModels.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "(ContactName Value)"
             ElseIf ItemModel IsNot Nothing Then
                 Return ItemModel.ContactName
@@ -568,7 +568,7 @@ Public Class Event_SelectOnLineAvailabilityViewModel
     <VSEditor("tblEvent", "Cost")>
     Public Property Cost As Decimal
         Get
-            If Global.Tortenix.Xperios.ViewModels.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return 1
             ElseIf ItemModel IsNot Nothing Then
                 Return ItemModel.Cost
@@ -656,7 +656,7 @@ Public Class Event_SelectOnLineAvailabilityViewModel
     <VSEditor("tblEvent", "Deposit")>
     Public Property Deposit As Decimal
         Get
-            If Global.Tortenix.Xperios.ViewModels.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return 1
             ElseIf ItemModel IsNot Nothing Then
                 Return ItemModel.Deposit
@@ -744,7 +744,7 @@ Public Class Event_SelectOnLineAvailabilityViewModel
     <VSEditor("tblEvent", "EndDate")>
     Public Property EndDate As DateTime
         Get
-            If Global.Tortenix.Xperios.ViewModels.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return CDate("01-Jan-2000")
             ElseIf ItemModel IsNot Nothing Then
                 Return ItemModel.EndDate
@@ -819,7 +819,7 @@ Public Class Event_SelectOnLineAvailabilityViewModel
     <VSEditor("tblEvent", "EventCode", MaxLength:=30)>
     Public Property EventCode As String
         Get
-            If Global.Tortenix.Xperios.ViewModels.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "(EventCode Value)"
             ElseIf ItemModel IsNot Nothing Then
                 Return ItemModel.EventCode
@@ -895,7 +895,7 @@ Public Class Event_SelectOnLineAvailabilityViewModel
     <VSEditor("tblEvent", "EventDsc", MaxLength:=100)>
     Public Property EventDsc As String
         Get
-            If Global.Tortenix.Xperios.ViewModels.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "(EventDsc Value)"
             ElseIf ItemModel IsNot Nothing Then
                 Return ItemModel.EventDsc
@@ -969,7 +969,7 @@ Public Class Event_SelectOnLineAvailabilityViewModel
     <VSEditor("tblEvent", "EventID")>
     Public Property EventID As Guid
         Get
-            If Global.Tortenix.Xperios.ViewModels.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             ElseIf ItemModel IsNot Nothing Then
                 Return ItemModel.EventID
@@ -1040,7 +1040,7 @@ Public Class Event_SelectOnLineAvailabilityViewModel
     <VSEditor("tblEvent", "FullDsc", MaxLength:=10000)>
     Public Property FullDsc As String
         Get
-            If Global.Tortenix.Xperios.ViewModels.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "(FullDsc Value)"
             ElseIf ItemModel IsNot Nothing Then
                 Return ItemModel.FullDsc
@@ -1113,7 +1113,7 @@ Public Class Event_SelectOnLineAvailabilityViewModel
     <VSEditor("tblEvent", "MinimumRequirements", MaxLength:=10000)>
     Public Property MinimumRequirements As String
         Get
-            If Global.Tortenix.Xperios.ViewModels.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "(MinimumRequirements Value)"
             ElseIf ItemModel IsNot Nothing Then
                 Return ItemModel.MinimumRequirements
@@ -1187,7 +1187,7 @@ Public Class Event_SelectOnLineAvailabilityViewModel
     <VSEditor("tblEvent", "ServiceType")>
     Public Property ServiceType As Guid
         Get
-            If Global.Tortenix.Xperios.ViewModels.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             ElseIf ItemModel IsNot Nothing Then
                 Return ItemModel.ServiceType
@@ -1269,7 +1269,7 @@ Public Class Event_SelectOnLineAvailabilityViewModel
     <VSEditor("tblEvent", "StartDate")>
     Public Property StartDate As DateTime
         Get
-            If Global.Tortenix.Xperios.ViewModels.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return CDate("01-Jan-2000")
             ElseIf ItemModel IsNot Nothing Then
                 Return ItemModel.StartDate
@@ -1341,7 +1341,7 @@ Public Class Event_SelectOnLineAvailabilityViewModel
     <VSEditor("tblEvent", "VenueDsc", MaxLength:=255)>
     Public Property VenueDsc As String
         Get
-            If Global.Tortenix.Xperios.ViewModels.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "(VenueDsc Value)"
             ElseIf ItemModel IsNot Nothing Then
                 Return ItemModel.VenueDsc
@@ -1429,7 +1429,7 @@ Public Class Event_SelectOnLineAvailabilityViewModel
     ''' </summary>
     Public Sub New(ParentCollection As Event_SelectOnLineAvailabilityViewModelCollection, Attach As Boolean)
         MyBase.New()
-        If Not (Global.Tortenix.Xperios.ViewModels.Bootstrapper.IsDesignMode) Then
+        If Not (Bootstrapper.IsDesignMode) Then
             ' ParentListCollection is set before the Add so that Me.ParentCollection resolves to
             ' the collection passed in. The parameter has the same name as the property, which is
             ' why the property is reached through Me.

@@ -58,7 +58,7 @@ Partial Public Class ExamRecordViewModel
             ' The user lookup uses the PupilID_-prefixed key, while the language lookup uses
             ' the bare column name, with the English text passed as the default. Renaming
             ' either key changes which label text is found.
-            If (Not Me.UserGetLabelDsc("PupilID_BlockAllCommunication", retField)) Then retField = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("BlockAllCommunication", "Block All Communication")
+            If (Not Me.UserGetLabelDsc("PupilID_BlockAllCommunication", retField)) Then retField = XperiosLanguage.GetLanguageString("BlockAllCommunication", "Block All Communication")
             Return retField
         End Get
     End Property
@@ -93,7 +93,7 @@ Partial Public Class ExamRecordViewModel
     Public ReadOnly Property PupilID_Archive_Label As String
         Get
             Dim retField As String = ("")
-            If (Not Me.UserGetLabelDsc("PupilID_Archive", retField)) Then retField = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("Archive", "Archive")
+            If (Not Me.UserGetLabelDsc("PupilID_Archive", retField)) Then retField = XperiosLanguage.GetLanguageString("Archive", "Archive")
             Return retField
         End Get
     End Property
@@ -128,7 +128,7 @@ Partial Public Class ExamRecordViewModel
     Public ReadOnly Property PupilID_Contact2IncludeInCorrespondence_Label As String
         Get
             Dim retField As String = ("")
-            If (Not Me.UserGetLabelDsc("PupilID_Contact2IncludeInCorrespondence", retField)) Then retField = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("Contact2IncludeInCorrespondence", "Contact 2 Include In Correspondence")
+            If (Not Me.UserGetLabelDsc("PupilID_Contact2IncludeInCorrespondence", retField)) Then retField = XperiosLanguage.GetLanguageString("Contact2IncludeInCorrespondence", "Contact 2 Include In Correspondence")
             Return retField
         End Get
     End Property
@@ -163,7 +163,7 @@ Partial Public Class ExamRecordViewModel
     Public ReadOnly Property PupilID_MatureStudent_Label As String
         Get
             Dim retField As String = ("")
-            If (Not Me.UserGetLabelDsc("PupilID_MatureStudent", retField)) Then retField = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("MatureStudent", "Mature Student")
+            If (Not Me.UserGetLabelDsc("PupilID_MatureStudent", retField)) Then retField = XperiosLanguage.GetLanguageString("MatureStudent", "Mature Student")
             Return retField
         End Get
     End Property
@@ -203,7 +203,7 @@ Partial Public Class ExamRecordViewModel
     Public ReadOnly Property PupilID_Pronouns_Label As String
         Get
             Dim retField As String = ("")
-            If (Not Me.UserGetLabelDsc("PupilID_Pronouns", retField)) Then retField = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("Pronouns", "Pronouns")
+            If (Not Me.UserGetLabelDsc("PupilID_Pronouns", retField)) Then retField = XperiosLanguage.GetLanguageString("Pronouns", "Pronouns")
             Return retField
         End Get
     End Property
@@ -245,7 +245,7 @@ Partial Public Class ExamRecordViewModel
     Public ReadOnly Property PupilID_GenderSelfIdentify_Label As String
         Get
             Dim retField As String = ("")
-            If (Not Me.UserGetLabelDsc("PupilID_GenderSelfIdentify", retField)) Then retField = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("GenderSelfIdentify", "Gender Self Identify")
+            If (Not Me.UserGetLabelDsc("PupilID_GenderSelfIdentify", retField)) Then retField = XperiosLanguage.GetLanguageString("GenderSelfIdentify", "Gender Self Identify")
             Return retField
         End Get
     End Property
@@ -284,7 +284,7 @@ Partial Public Class ExamRecordViewModel
     Public ReadOnly Property PupilID_EthnicitySelfIdentify_Label As String
         Get
             Dim retField As String = ("")
-            If (Not Me.UserGetLabelDsc("PupilID_EthnicitySelfIdentify", retField)) Then retField = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("EthnicitySelfIdentify", "Ethnicity Self Identify")
+            If (Not Me.UserGetLabelDsc("PupilID_EthnicitySelfIdentify", retField)) Then retField = XperiosLanguage.GetLanguageString("EthnicitySelfIdentify", "Ethnicity Self Identify")
             Return retField
         End Get
     End Property
@@ -324,7 +324,7 @@ Partial Public Class ExamRecordViewModel
         Get
             Dim retField As String = ("")
             ' The default text passed here is identical to the language key.
-            If (Not Me.UserGetLabelDsc("PupilID_FSM", retField)) Then retField = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("FSM", "FSM")
+            If (Not Me.UserGetLabelDsc("PupilID_FSM", retField)) Then retField = XperiosLanguage.GetLanguageString("FSM", "FSM")
             Return retField
         End Get
     End Property
@@ -363,7 +363,7 @@ Partial Public Class ExamRecordViewModel
     Public ReadOnly Property PupilID_PupilPremium_Label As String
         Get
             Dim retField As String = ("")
-            If (Not Me.UserGetLabelDsc("PupilID_PupilPremium", retField)) Then retField = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("PupilPremium", "Pupil Premium")
+            If (Not Me.UserGetLabelDsc("PupilID_PupilPremium", retField)) Then retField = XperiosLanguage.GetLanguageString("PupilPremium", "Pupil Premium")
             Return retField
         End Get
     End Property
@@ -423,7 +423,7 @@ Partial Public Class ExamRecordViewModel
     Public ReadOnly Property PupilID_ConsentDate1_Label As String
         Get
             Dim retField As String = ("")
-            If (Not Me.UserGetLabelDsc("PupilID_ConsentDate1", retField)) Then retField = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ConsentDate1", "Consent Date 1")
+            If (Not Me.UserGetLabelDsc("PupilID_ConsentDate1", retField)) Then retField = XperiosLanguage.GetLanguageString("ConsentDate1", "Consent Date 1")
             Return retField
         End Get
     End Property
@@ -470,7 +470,7 @@ Partial Public Class ExamRecordViewModel
     Public ReadOnly Property PupilID_ConsentDate2_Label As String
         Get
             Dim retField As String = ("")
-            If (Not Me.UserGetLabelDsc("PupilID_ConsentDate2", retField)) Then retField = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ConsentDate2", "Consent Date 2")
+            If (Not Me.UserGetLabelDsc("PupilID_ConsentDate2", retField)) Then retField = XperiosLanguage.GetLanguageString("ConsentDate2", "Consent Date 2")
             Return retField
         End Get
     End Property
@@ -515,7 +515,7 @@ Partial Public Class ExamRecordViewModel
     Public ReadOnly Property PupilID_ConsentDate3_Label As String
         Get
             Dim retField As String = ("")
-            If (Not Me.UserGetLabelDsc("PupilID_ConsentDate3", retField)) Then retField = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ConsentDate3", "Consent Date 3")
+            If (Not Me.UserGetLabelDsc("PupilID_ConsentDate3", retField)) Then retField = XperiosLanguage.GetLanguageString("ConsentDate3", "Consent Date 3")
             Return retField
         End Get
     End Property
@@ -560,7 +560,7 @@ Partial Public Class ExamRecordViewModel
     Public ReadOnly Property PupilID_ConsentDate4_Label As String
         Get
             Dim retField As String = ("")
-            If (Not Me.UserGetLabelDsc("PupilID_ConsentDate4", retField)) Then retField = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ConsentDate4", "Consent Date 4")
+            If (Not Me.UserGetLabelDsc("PupilID_ConsentDate4", retField)) Then retField = XperiosLanguage.GetLanguageString("ConsentDate4", "Consent Date 4")
             Return retField
         End Get
     End Property
@@ -605,7 +605,7 @@ Partial Public Class ExamRecordViewModel
     Public ReadOnly Property PupilID_ConsentDate5_Label As String
         Get
             Dim retField As String = ("")
-            If (Not Me.UserGetLabelDsc("PupilID_ConsentDate5", retField)) Then retField = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ConsentDate5", "Consent Date 5")
+            If (Not Me.UserGetLabelDsc("PupilID_ConsentDate5", retField)) Then retField = XperiosLanguage.GetLanguageString("ConsentDate5", "Consent Date 5")
             Return retField
         End Get
     End Property
@@ -650,7 +650,7 @@ Partial Public Class ExamRecordViewModel
     Public ReadOnly Property PupilID_ConsentDate6_Label As String
         Get
             Dim retField As String = ("")
-            If (Not Me.UserGetLabelDsc("PupilID_ConsentDate6", retField)) Then retField = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ConsentDate6", "Consent Date 6")
+            If (Not Me.UserGetLabelDsc("PupilID_ConsentDate6", retField)) Then retField = XperiosLanguage.GetLanguageString("ConsentDate6", "Consent Date 6")
             Return retField
         End Get
     End Property
@@ -688,7 +688,7 @@ Partial Public Class ExamRecordViewModel
     Public ReadOnly Property PupilID_ConsentGiven1_Label As String
         Get
             Dim retField As String = ("")
-            If (Not Me.UserGetLabelDsc("PupilID_ConsentGiven1", retField)) Then retField = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ConsentGiven1", "Consent Given 1")
+            If (Not Me.UserGetLabelDsc("PupilID_ConsentGiven1", retField)) Then retField = XperiosLanguage.GetLanguageString("ConsentGiven1", "Consent Given 1")
             Return retField
         End Get
     End Property
@@ -724,7 +724,7 @@ Partial Public Class ExamRecordViewModel
     Public ReadOnly Property PupilID_ConsentGiven2_Label As String
         Get
             Dim retField As String = ("")
-            If (Not Me.UserGetLabelDsc("PupilID_ConsentGiven2", retField)) Then retField = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ConsentGiven2", "Consent Given 2")
+            If (Not Me.UserGetLabelDsc("PupilID_ConsentGiven2", retField)) Then retField = XperiosLanguage.GetLanguageString("ConsentGiven2", "Consent Given 2")
             Return retField
         End Get
     End Property
@@ -756,7 +756,7 @@ Partial Public Class ExamRecordViewModel
     Public ReadOnly Property PupilID_ConsentGiven3_Label As String
         Get
             Dim retField As String = ("")
-            If (Not Me.UserGetLabelDsc("PupilID_ConsentGiven3", retField)) Then retField = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ConsentGiven3", "Consent Given 3")
+            If (Not Me.UserGetLabelDsc("PupilID_ConsentGiven3", retField)) Then retField = XperiosLanguage.GetLanguageString("ConsentGiven3", "Consent Given 3")
             Return retField
         End Get
     End Property
@@ -788,7 +788,7 @@ Partial Public Class ExamRecordViewModel
     Public ReadOnly Property PupilID_ConsentGiven4_Label As String
         Get
             Dim retField As String = ("")
-            If (Not Me.UserGetLabelDsc("PupilID_ConsentGiven4", retField)) Then retField = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ConsentGiven4", "Consent Given 4")
+            If (Not Me.UserGetLabelDsc("PupilID_ConsentGiven4", retField)) Then retField = XperiosLanguage.GetLanguageString("ConsentGiven4", "Consent Given 4")
             Return retField
         End Get
     End Property
@@ -820,7 +820,7 @@ Partial Public Class ExamRecordViewModel
     Public ReadOnly Property PupilID_ConsentGiven5_Label As String
         Get
             Dim retField As String = ("")
-            If (Not Me.UserGetLabelDsc("PupilID_ConsentGiven5", retField)) Then retField = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ConsentGiven5", "Consent Given 5")
+            If (Not Me.UserGetLabelDsc("PupilID_ConsentGiven5", retField)) Then retField = XperiosLanguage.GetLanguageString("ConsentGiven5", "Consent Given 5")
             Return retField
         End Get
     End Property

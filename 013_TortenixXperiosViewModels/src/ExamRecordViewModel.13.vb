@@ -28,7 +28,7 @@ Partial Public Class ExamRecordViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' Both branches return True, so the view mode changes nothing for this field.
                     Select Case ViewMode
-                        Case Tortenix.Xperios.ViewModels.ModelViewModeEnum.View
+                        Case TortenixCoreEnums.ModelViewModeEnum.View
                             Return True
                         Case Else
                             Return True
@@ -81,7 +81,7 @@ Partial Public Class ExamRecordViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.ViewModels.ModelViewModeEnum.View
+                        Case TortenixCoreEnums.ModelViewModeEnum.View
                             Return True
                         Case Else
                             Return True
@@ -124,7 +124,7 @@ Partial Public Class ExamRecordViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.ViewModels.ModelViewModeEnum.View
+                        Case TortenixCoreEnums.ModelViewModeEnum.View
                             ' In Visual Basic, comparing Nothing with "" using = gives True. So in
                             ' view mode this hides the field both when no pupil is linked and when
                             ' the name is blank. Text made only of spaces is not empty and stays
@@ -168,7 +168,7 @@ Partial Public Class ExamRecordViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.ViewModels.ModelViewModeEnum.View
+                        Case TortenixCoreEnums.ModelViewModeEnum.View
                             ' Same empty test as the doctor's name: Nothing and "" both hide the
                             ' field in view mode.
                             If PupilID_DoctorsSurgery = "" Then Return False
@@ -212,7 +212,7 @@ Partial Public Class ExamRecordViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.ViewModels.ModelViewModeEnum.View
+                        Case TortenixCoreEnums.ModelViewModeEnum.View
                             If PupilID_DoctorsAddress = "" Then Return False
                             Return True
                         Case Else
@@ -250,7 +250,7 @@ Partial Public Class ExamRecordViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.ViewModels.ModelViewModeEnum.View
+                        Case TortenixCoreEnums.ModelViewModeEnum.View
                             If PupilID_DoctorsTelNo = "" Then Return False
                             Return True
                         Case Else
@@ -311,7 +311,7 @@ Partial Public Class ExamRecordViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.ViewModels.ModelViewModeEnum.View
+                        Case TortenixCoreEnums.ModelViewModeEnum.View
                             ' This tests the Nullable itself. Any date that is present, whatever
                             ' its value, keeps the field shown.
                             If PupilID_AssistedPurchaseDate Is Nothing Then Return False
@@ -357,7 +357,7 @@ Partial Public Class ExamRecordViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.ViewModels.ModelViewModeEnum.View
+                        Case TortenixCoreEnums.ModelViewModeEnum.View
                             If Subject_SubjectDsc = "" Then Return False
                             Return True
                         Case Else
@@ -398,7 +398,7 @@ Partial Public Class ExamRecordViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.ViewModels.ModelViewModeEnum.View
+                        Case TortenixCoreEnums.ModelViewModeEnum.View
                             ' A missing subject and a subject with no resource group both hide
                             ' this field in view mode.
                             If Subject_ResourceGroup Is Nothing Then Return False
@@ -434,7 +434,7 @@ Partial Public Class ExamRecordViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.ViewModels.ModelViewModeEnum.View
+                        Case TortenixCoreEnums.ModelViewModeEnum.View
                             Return True
                         Case Else
                             Return True
@@ -486,7 +486,7 @@ Partial Public Class ExamRecordViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.ViewModels.ModelViewModeEnum.View
+                        Case TortenixCoreEnums.ModelViewModeEnum.View
                             ' Hidden in view mode when the teacher has no start date or no teacher
                             ' is linked.
                             If TeacherID_DateStarted Is Nothing Then Return False
@@ -538,7 +538,7 @@ Partial Public Class ExamRecordViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.ViewModels.ModelViewModeEnum.View
+                        Case TortenixCoreEnums.ModelViewModeEnum.View
                             ' Hidden in view mode when there is no finish date, so a teacher still
                             ' in post shows no finish row there.
                             If TeacherID_DateFinished Is Nothing Then Return False
@@ -579,7 +579,7 @@ Partial Public Class ExamRecordViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.ViewModels.ModelViewModeEnum.View
+                        Case TortenixCoreEnums.ModelViewModeEnum.View
                             ' Nothing and "" both hide this in view mode, as with the other string
                             ' fields.
                             If TeacherID_PayReference = "" Then Return False
@@ -631,7 +631,7 @@ Partial Public Class ExamRecordViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.ViewModels.ModelViewModeEnum.View
+                        Case TortenixCoreEnums.ModelViewModeEnum.View
                             If TeacherID_DOB Is Nothing Then Return False
                             Return True
                         Case Else
@@ -676,7 +676,7 @@ Partial Public Class ExamRecordViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.ViewModels.ModelViewModeEnum.View
+                        Case TortenixCoreEnums.ModelViewModeEnum.View
                             Return True
                         Case Else
                             Return True
@@ -715,7 +715,7 @@ Partial Public Class ExamRecordViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.ViewModels.ModelViewModeEnum.View
+                        Case TortenixCoreEnums.ModelViewModeEnum.View
                             ' Blank or missing numbers hide the field in view mode only.
                             If TeacherID_DfEENo = "" Then Return False
                             Return True
@@ -757,7 +757,7 @@ Partial Public Class ExamRecordViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.ViewModels.ModelViewModeEnum.View
+                        Case TortenixCoreEnums.ModelViewModeEnum.View
                             If TeacherID_TravelBase = "" Then Return False
                             Return True
                         Case Else
@@ -799,7 +799,7 @@ Partial Public Class ExamRecordViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.ViewModels.ModelViewModeEnum.View
+                        Case TortenixCoreEnums.ModelViewModeEnum.View
                             ' A missing teacher and a teacher with no area give the same Nothing
                             ' here.
                             If TeacherID_Area Is Nothing Then Return False
@@ -839,7 +839,7 @@ Partial Public Class ExamRecordViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.ViewModels.ModelViewModeEnum.View
+                        Case TortenixCoreEnums.ModelViewModeEnum.View
                             If TeacherID_Faculty Is Nothing Then Return False
                             Return True
                         Case Else
@@ -880,7 +880,7 @@ Partial Public Class ExamRecordViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.ViewModels.ModelViewModeEnum.View
+                        Case TortenixCoreEnums.ModelViewModeEnum.View
                             If TeacherID_LineManager Is Nothing Then Return False
                             Return True
                         Case Else

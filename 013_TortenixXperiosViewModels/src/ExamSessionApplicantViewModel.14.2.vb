@@ -28,7 +28,7 @@ Partial Public Class ExamSessionApplicantViewModel
     <Core.VSEditor("tblDebtor", "Archive")>
     Public ReadOnly Property Debtor_Archive() As Boolean
         Get
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then Return False
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return False
             Return Me.Debtor_DebtorLK?.Archive
         End Get
     End Property
@@ -111,7 +111,7 @@ Partial Public Class ExamSessionApplicantViewModel
     ''' </summary>
     Public ReadOnly Property DiscountCodeID_DisplayName As String
         Get
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then Return "(DisplayName)"
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return "(DisplayName)"
             ' Reads through the lookup on every access, so it follows changes to DiscountCodeID
             ' without a separate refresh.
             Return Me.DiscountCodeID_DiscountCodeLK?.DisplayName

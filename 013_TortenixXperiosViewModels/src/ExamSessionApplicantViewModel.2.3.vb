@@ -81,11 +81,11 @@ Partial Public Class ExamSessionApplicantViewModel
             ' User code can force Show or Hide. Any other result uses the standard rule: in Browse
             ' mode the field is shown only when set, and in every other mode it is always shown.
             Select Case UserCodeCheckVisibility("Booker")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case Else
                     'Standard logic
-                    If MyBase.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                    If MyBase.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                         Return If(Booker.HasValue, True, False)
                     Else
                         Return True
@@ -177,11 +177,11 @@ Partial Public Class ExamSessionApplicantViewModel
     Public Overrides ReadOnly Property Bursary1_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("Bursary1")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case Else
                     'Standard logic
-                    If MyBase.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                    If MyBase.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                         Return If(Bursary1.HasValue, True, False)
                     Else
                         Return True
@@ -251,11 +251,11 @@ Partial Public Class ExamSessionApplicantViewModel
     Public Overrides ReadOnly Property Bursary1Amt_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("Bursary1Amt")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case Else
                     'Standard logic
-                    If MyBase.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                    If MyBase.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                         ' A Decimal has no unset state, so an amount of exactly 0 is treated as
                         ' empty and hidden when browsing.
                         Return If(Bursary1Amt = 0, False, True)
@@ -309,11 +309,11 @@ Partial Public Class ExamSessionApplicantViewModel
     Public Overrides ReadOnly Property Bursary2_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("Bursary2")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case Else
                     'Standard logic
-                    If MyBase.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                    If MyBase.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                         Return If(Bursary2.HasValue, True, False)
                     Else
                         Return True
@@ -341,11 +341,11 @@ Partial Public Class ExamSessionApplicantViewModel
     Public Overrides ReadOnly Property Bursary2Amt_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("Bursary2Amt")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case Else
                     'Standard logic
-                    If MyBase.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                    If MyBase.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                         ' A Decimal has no unset state, so an amount of exactly 0 is treated as
                         ' empty and hidden when browsing.
                         Return If(Bursary2Amt = 0, False, True)
@@ -396,11 +396,11 @@ Partial Public Class ExamSessionApplicantViewModel
     Public Overrides ReadOnly Property ChangeRequestDate_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("ChangeRequestDate")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case Else
                     'Standard logic
-                    If MyBase.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                    If MyBase.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                         Return If(ChangeRequestDate.HasValue, True, False)
                     Else
                         Return True
@@ -417,11 +417,11 @@ Partial Public Class ExamSessionApplicantViewModel
     Public Overrides ReadOnly Property ChangeRequestInfo_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("ChangeRequestInfo")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case Else
                     'Standard logic
-                    If MyBase.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+                    If MyBase.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
                         ' In Visual Basic, Nothing compares equal to "", so both missing and empty
                         ' text hide the field when browsing.
                         Return If(ChangeRequestInfo = "", False, True)

@@ -30,7 +30,7 @@ Public Class ExamSessionSubjectViewModelCollection
 			' A user-defined label takes precedence. Otherwise the language string is used, with
 			' the given text as its default.
 			If Me.UserGetLabelDsc("ExamSession", sValue) = False Then
-				sValue = Xperios.Core.Language.XperiosLanguage.GetLanguageString("ExamSession", "Exam Session")
+				sValue = XperiosLanguage.GetLanguageString("ExamSession", "Exam Session")
 			End If
 			Return sValue
 		End Get
@@ -40,7 +40,7 @@ Public Class ExamSessionSubjectViewModelCollection
 		Get
 			Dim sValue As String = ""
 			If Me.UserGetLabelDsc("ExamSessionSubject", sValue) = False Then
-				sValue = Xperios.Core.Language.XperiosLanguage.GetLanguageString("ExamSessionSubject", "Exam Session Subject")
+				sValue = XperiosLanguage.GetLanguageString("ExamSessionSubject", "Exam Session Subject")
 			End If
 			Return sValue
 		End Get
@@ -50,7 +50,7 @@ Public Class ExamSessionSubjectViewModelCollection
 		Get
 			Dim sValue As String = ""
 			If Me.UserGetLabelDsc("Subject", sValue) = False Then
-				sValue = Xperios.Core.Language.XperiosLanguage.GetLanguageString("Subject", "Subject")
+				sValue = XperiosLanguage.GetLanguageString("Subject", "Subject")
 			End If
 			Return sValue
 		End Get

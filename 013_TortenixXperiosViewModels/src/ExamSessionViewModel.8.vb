@@ -54,7 +54,7 @@ Partial Public Class ExamSessionViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' The empty-value check applies only in display mode. In any other view
                     ' mode the field is shown even when it has no value.
-                    If ViewMode = Core.ViewMode.Display Then
+                    If ViewMode = TortenixCoreEnums.ViewMode.Display Then
                         ' Only an absent Guid hides the field. The empty Guid still counts as
                         ' a value and is shown.
                         If Not Me.ServiceType_ResourceServiceType.HasValue Then Return False
@@ -91,7 +91,7 @@ Partial Public Class ExamSessionViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Core.ViewMode.Display Then
+                    If ViewMode = TortenixCoreEnums.ViewMode.Display Then
                         ' In Visual Basic, comparing a string with "" using = is also True for
                         ' Nothing. So both a missing service type and an empty text hide the
                         ' field in display mode.
@@ -126,7 +126,7 @@ Partial Public Class ExamSessionViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Core.ViewMode.Display Then
+                    If ViewMode = TortenixCoreEnums.ViewMode.Display Then
                         If Me.ServiceType_ApplicationText = "" Then Return False
                     End If
                     Return True
@@ -158,7 +158,7 @@ Partial Public Class ExamSessionViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Core.ViewMode.Display Then
+                    If ViewMode = TortenixCoreEnums.ViewMode.Display Then
                         If Me.ServiceType_AcceptedText = "" Then Return False
                     End If
                     Return True
@@ -190,7 +190,7 @@ Partial Public Class ExamSessionViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Core.ViewMode.Display Then
+                    If ViewMode = TortenixCoreEnums.ViewMode.Display Then
                         If Me.ServiceType_OfferAcceptanceInfo = "" Then Return False
                     End If
                     Return True
@@ -222,7 +222,7 @@ Partial Public Class ExamSessionViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Core.ViewMode.Display Then
+                    If ViewMode = TortenixCoreEnums.ViewMode.Display Then
                         If Me.ServiceType_WithdrawalEmailText = "" Then Return False
                     End If
                     Return True
@@ -256,7 +256,7 @@ Partial Public Class ExamSessionViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Core.ViewMode.Display Then
+                    If ViewMode = TortenixCoreEnums.ViewMode.Display Then
                     End If
                     Return True
             End Select
@@ -287,7 +287,7 @@ Partial Public Class ExamSessionViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Core.ViewMode.Display Then
+                    If ViewMode = TortenixCoreEnums.ViewMode.Display Then
                     End If
                     Return True
             End Select
@@ -318,7 +318,7 @@ Partial Public Class ExamSessionViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Core.ViewMode.Display Then
+                    If ViewMode = TortenixCoreEnums.ViewMode.Display Then
                     End If
                     Return True
             End Select
@@ -349,7 +349,7 @@ Partial Public Class ExamSessionViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Core.ViewMode.Display Then
+                    If ViewMode = TortenixCoreEnums.ViewMode.Display Then
                     End If
                     Return True
             End Select
@@ -380,7 +380,7 @@ Partial Public Class ExamSessionViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Core.ViewMode.Display Then
+                    If ViewMode = TortenixCoreEnums.ViewMode.Display Then
                     End If
                     Return True
             End Select
@@ -413,7 +413,7 @@ Partial Public Class ExamSessionViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Core.ViewMode.Display Then
+                    If ViewMode = TortenixCoreEnums.ViewMode.Display Then
                         ' A reminder period of zero hides the field in display mode. Any other
                         ' value, including a negative one, shows it.
                         If Me.ServiceType_ProgressActivitiesReminderPeriod = 0 Then Return False
@@ -449,7 +449,7 @@ Partial Public Class ExamSessionViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' Unlike the reminder period, a time limit of zero is still shown in
                     ' display mode.
-                    If ViewMode = Core.ViewMode.Display Then
+                    If ViewMode = TortenixCoreEnums.ViewMode.Display Then
                     End If
                     Return True
             End Select
@@ -511,7 +511,7 @@ Partial Public Class ExamSessionViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Core.ViewMode.Display Then
+                    If ViewMode = TortenixCoreEnums.ViewMode.Display Then
                     End If
                     Return True
             End Select
@@ -592,7 +592,7 @@ Partial Public Class ExamSessionViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' An overrun of zero is still shown in display mode. There is no empty
                     ' check for this column.
-                    If ViewMode = Core.ViewMode.Display Then
+                    If ViewMode = TortenixCoreEnums.ViewMode.Display Then
                     End If
                     Return True
             End Select
@@ -647,7 +647,7 @@ Partial Public Class ExamSessionViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Core.ViewMode.Display Then
+                    If ViewMode = TortenixCoreEnums.ViewMode.Display Then
                         ' Both Nothing and "" hide the frequency in display mode, as with the
                         ' text fields.
                         If Me.ServiceType_InvoiceFrequency = "" Then Return False
@@ -709,7 +709,7 @@ Partial Public Class ExamSessionViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Core.ViewMode.Display Then
+                    If ViewMode = TortenixCoreEnums.ViewMode.Display Then
                     End If
                     Return True
             End Select
@@ -740,7 +740,7 @@ Partial Public Class ExamSessionViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Core.ViewMode.Display Then
+                    If ViewMode = TortenixCoreEnums.ViewMode.Display Then
                     End If
                     Return True
             End Select

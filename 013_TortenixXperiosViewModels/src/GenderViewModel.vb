@@ -179,7 +179,7 @@ Public Class GenderViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.ViewModes.View
+                        Case TortenixCoreEnums.ViewModes.View
                             ' In Visual Basic, comparing with "" is also True for Nothing, so
                             ' a missing description hides the field in View mode.
                             If GenderDsc = "" Then
@@ -252,7 +252,7 @@ Public Class GenderViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.ViewModes.View
+                        Case TortenixCoreEnums.ViewModes.View
                             ' In Visual Basic, comparing with "" is also True for Nothing, so
                             ' a missing pronoun hides the field in View mode.
                             If Pronoun = "" Then

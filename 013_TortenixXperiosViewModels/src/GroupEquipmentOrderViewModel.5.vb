@@ -37,7 +37,7 @@ Partial Public Class GroupEquipmentOrderViewModel
             ' In design mode a fixed sample value is returned so the designer can render without a
             ' loaded lookup row. Because this value is never Nothing, the nullable fields are
             ' visible in design mode even under the Display rule.
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
+            If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             ' Every value on this screen is read through GroupMemberID_GroupMemberLK and is
             ' read-only. The ?. operator yields Nothing for this Guid? when no lookup row is
             ' present.
@@ -78,7 +78,7 @@ Partial Public Class GroupEquipmentOrderViewModel
     End Property
     <VSEditor("tblGroupMember", "VATCode")> Public ReadOnly Property GroupMemberID_VATCode As Guid
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
+            If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Return GroupMemberID_GroupMemberLK?.VATCode
         End Get
     End Property
@@ -112,7 +112,7 @@ Partial Public Class GroupEquipmentOrderViewModel
     End Property
     <VSEditor("tblGroup", "GroupDsc", MaxLength:=100)> Public ReadOnly Property GroupMemberID_GroupDsc As String
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return "(GroupDsc Value)"
+            If Bootstrapper.IsDesignMode Then Return "(GroupDsc Value)"
             ' The ?. operator returns Nothing for the string when the lookup row is absent. The
             ' Display-mode check on it treats Nothing the same as "".
             Return GroupMemberID_GroupMemberLK?.GroupDsc
@@ -152,7 +152,7 @@ Partial Public Class GroupEquipmentOrderViewModel
     End Property
     <VSEditor("tblGroup", "ServiceType")> Public ReadOnly Property GroupMemberID_ServiceType As Guid
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
+            If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Return GroupMemberID_GroupMemberLK?.ServiceType
         End Get
     End Property
@@ -185,7 +185,7 @@ Partial Public Class GroupEquipmentOrderViewModel
     End Property
     <VSEditor("tblServiceType", "ServiceTypeDsc", MaxLength:=100)> Public ReadOnly Property GroupMemberID_ServiceTypeDsc As String
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return "(ServiceTypeDsc Value)"
+            If Bootstrapper.IsDesignMode Then Return "(ServiceTypeDsc Value)"
             Return GroupMemberID_GroupMemberLK?.ServiceTypeDsc
         End Get
     End Property
@@ -223,7 +223,7 @@ Partial Public Class GroupEquipmentOrderViewModel
     <VSEditor("tblServiceType", "ServiceTypeCategory")> Public ReadOnly Property GroupMemberID_ServiceTypeCategory As Byte
         Get
             ' The design-time category is fixed at 1 so the designer shows a non-default number.
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return 1
+            If Bootstrapper.IsDesignMode Then Return 1
             Return GroupMemberID_GroupMemberLK?.ServiceTypeCategory
         End Get
     End Property
@@ -258,7 +258,7 @@ Partial Public Class GroupEquipmentOrderViewModel
         Get
             ' Boolean fields show False in design mode. Their visibility does not depend on the
             ' value, so they stay visible either way.
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return False
+            If Bootstrapper.IsDesignMode Then Return False
             Return GroupMemberID_GroupMemberLK?.UseOfferProcess
         End Get
     End Property
@@ -295,7 +295,7 @@ Partial Public Class GroupEquipmentOrderViewModel
     ''' </summary>
     <VSEditor("tblServiceType", "InvoiceFrequency", MaxLength:=1)> Public ReadOnly Property GroupMemberID_InvoiceFrequency As String
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return "(InvoiceFrequency Value)"
+            If Bootstrapper.IsDesignMode Then Return "(InvoiceFrequency Value)"
             Return GroupMemberID_GroupMemberLK?.InvoiceFrequency
         End Get
     End Property
@@ -332,7 +332,7 @@ Partial Public Class GroupEquipmentOrderViewModel
     End Property
     <VSEditor("tblServiceType", "DirectPurchase")> Public ReadOnly Property GroupMemberID_DirectPurchase As Boolean
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return False
+            If Bootstrapper.IsDesignMode Then Return False
             Return GroupMemberID_GroupMemberLK?.DirectPurchase
         End Get
     End Property
@@ -363,7 +363,7 @@ Partial Public Class GroupEquipmentOrderViewModel
     End Property
     <VSEditor("tblContact", "FirstName", MaxLength:=30)> Public ReadOnly Property GroupMemberID_FirstName As String
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return "(FirstName Value)"
+            If Bootstrapper.IsDesignMode Then Return "(FirstName Value)"
             Return GroupMemberID_GroupMemberLK?.FirstName
         End Get
     End Property
@@ -400,7 +400,7 @@ Partial Public Class GroupEquipmentOrderViewModel
     End Property
     <VSEditor("tblContact", "LastName", MaxLength:=30)> Public ReadOnly Property GroupMemberID_LastName As String
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return "(LastName Value)"
+            If Bootstrapper.IsDesignMode Then Return "(LastName Value)"
             Return GroupMemberID_GroupMemberLK?.LastName
         End Get
     End Property
@@ -435,7 +435,7 @@ Partial Public Class GroupEquipmentOrderViewModel
     End Property
     <VSEditor("tblContact", "BlockAllCommunication")> Public ReadOnly Property GroupMemberID_BlockAllCommunication As Boolean
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return False
+            If Bootstrapper.IsDesignMode Then Return False
             Return GroupMemberID_GroupMemberLK?.BlockAllCommunication
         End Get
     End Property
@@ -468,7 +468,7 @@ Partial Public Class GroupEquipmentOrderViewModel
     End Property
     <VSEditor("tblGroupMember", "ProgressedFrom")> Public ReadOnly Property GroupMemberID_ProgressedFrom As Guid?
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
+            If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Return GroupMemberID_GroupMemberLK?.ProgressedFrom
         End Get
     End Property
@@ -505,7 +505,7 @@ Partial Public Class GroupEquipmentOrderViewModel
     End Property
     <VSEditor("tblGroupMember", "ProgressedTo")> Public ReadOnly Property GroupMemberID_ProgressedTo As Guid?
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
+            If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Return GroupMemberID_GroupMemberLK?.ProgressedTo
         End Get
     End Property
@@ -542,7 +542,7 @@ Partial Public Class GroupEquipmentOrderViewModel
         Get
             ' The design-time date is parsed by CDate, so the designer always has a non-Nothing
             ' date to format and show.
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return CDate("01-Jan-2000")
+            If Bootstrapper.IsDesignMode Then Return CDate("01-Jan-2000")
             Return GroupMemberID_GroupMemberLK?.ProgressedNotification
         End Get
     End Property
@@ -595,7 +595,7 @@ Partial Public Class GroupEquipmentOrderViewModel
     End Property
     <VSEditor("tblGroupMember", "TransferedFrom")> Public ReadOnly Property GroupMemberID_TransferedFrom As Guid?
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
+            If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Return GroupMemberID_GroupMemberLK?.TransferedFrom
         End Get
     End Property
@@ -632,7 +632,7 @@ Partial Public Class GroupEquipmentOrderViewModel
     End Property
     <VSEditor("tblGroupMember", "TransferedTo")> Public ReadOnly Property GroupMemberID_TransferedTo As Guid?
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
+            If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Return GroupMemberID_GroupMemberLK?.TransferedTo
         End Get
     End Property
@@ -667,7 +667,7 @@ Partial Public Class GroupEquipmentOrderViewModel
     End Property
     <VSEditor("tblGroup", "LedgerCode")> Public ReadOnly Property GroupMemberID_LedgerCode As Guid?
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
+            If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Return GroupMemberID_GroupMemberLK?.LedgerCode
         End Get
     End Property
@@ -704,7 +704,7 @@ Partial Public Class GroupEquipmentOrderViewModel
     End Property
     <VSEditor("tblLedgerCode", "LedgerCodeDsc", MaxLength:=50)> Public ReadOnly Property GroupMemberID_LedgerCodeDsc As String
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return "(LedgerCodeDsc Value)"
+            If Bootstrapper.IsDesignMode Then Return "(LedgerCodeDsc Value)"
             Return GroupMemberID_GroupMemberLK?.LedgerCodeDsc
         End Get
     End Property
@@ -743,7 +743,7 @@ Partial Public Class GroupEquipmentOrderViewModel
     End Property
     <VSEditor("tblLedgerCode", "LedgerCodeRef", MaxLength:=50)> Public ReadOnly Property GroupMemberID_LedgerCodeRef As String
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return "(LedgerCodeRef Value)"
+            If Bootstrapper.IsDesignMode Then Return "(LedgerCodeRef Value)"
             ' The reference string is Nothing when the lookup row is absent.
             Return GroupMemberID_GroupMemberLK?.LedgerCodeRef
         End Get

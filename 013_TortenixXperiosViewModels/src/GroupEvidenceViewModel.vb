@@ -563,7 +563,7 @@ Partial Public Class GroupEvidenceViewModel
     <VSEditor("tblGroupMember", "GroupID")>
     Public ReadOnly Property GroupMemberID_GroupID As System.Guid
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
                 Dim lk As LKGroupMemberViewModel = GroupMemberID_GroupMemberLK
@@ -603,7 +603,7 @@ Partial Public Class GroupEvidenceViewModel
     <VSEditor("tblGroupMember", "PupilID")>
     Public ReadOnly Property GroupMemberID_PupilID As System.Nullable(Of System.Guid)
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 ' In design mode Guid.Empty is returned with HasValue True, so the field stays
                 ' visible in designers.
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
@@ -642,7 +642,7 @@ Partial Public Class GroupEvidenceViewModel
     <VSEditor("tblGroupMember", "Status", MaxLength:=1)>
     Public ReadOnly Property GroupMemberID_Status As String
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 ' In design mode the status is "A", which the formatter shows as "Active".
                 Return "A"
             Else

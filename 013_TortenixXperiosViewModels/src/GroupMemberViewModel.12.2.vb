@@ -66,7 +66,7 @@ Partial Public Class GroupMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' Only View mode hides empty values. Every other mode shows the field even
                     ' when it is empty.
-                    If Me.ViewMode = DataProxy.ViewModes.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModes.View Then
                         ' Comparing a Decimal with Nothing compares it with 0. In View mode
                         ' this hides a stored zero and also the 0 returned for a missing line.
                         ' 0.00 counts as zero because Decimal equality ignores scale.
@@ -120,7 +120,7 @@ Partial Public Class GroupMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataProxy.ViewModes.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModes.View Then
                         ' No Remission set, or no invoice line at all, hides the field in View
                         ' mode.
                         If Not Term5InvoiceLineID_Remission.HasValue Then Return False
@@ -176,7 +176,7 @@ Partial Public Class GroupMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataProxy.ViewModes.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModes.View Then
                         ' A zero remission amount, stored or from a missing line, is hidden in
                         ' View mode.
                         If Term5InvoiceLineID_RemissionAmt = Nothing Then Return False
@@ -223,7 +223,7 @@ Partial Public Class GroupMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataProxy.ViewModes.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModes.View Then
                         ' This hides the field in View mode when no discount code is linked.
                         If Not Term5InvoiceLineID_DiscountCodeID.HasValue Then Return False
                         Return True
@@ -277,7 +277,7 @@ Partial Public Class GroupMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataProxy.ViewModes.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModes.View Then
                         ' A zero discount code amount is hidden in View mode.
                         If Term5InvoiceLineID_DiscountCodeAmt = Nothing Then Return False
                         Return True
@@ -329,7 +329,7 @@ Partial Public Class GroupMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataProxy.ViewModes.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModes.View Then
                         ' VB string equality treats Nothing as equal to "". This hides both a
                         ' missing line and a blank description in View mode.
                         If Term5InvoiceLineID_DiscountDsc = "" Then Return False
@@ -397,7 +397,7 @@ Partial Public Class GroupMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataProxy.ViewModes.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModes.View Then
                         ' Nothing and "" both count as empty here, so a line with no type is
                         ' hidden in View mode.
                         If Term5InvoiceLineID_SiblingDiscountType = "" Then Return False
@@ -491,7 +491,7 @@ Partial Public Class GroupMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataProxy.ViewModes.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModes.View Then
                         ' A Single equal to 0 is hidden in View mode, as is the 0 returned for
                         ' a missing line.
                         If Term5InvoiceLineID_SiblingDiscountValue = Nothing Then Return False
@@ -546,7 +546,7 @@ Partial Public Class GroupMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataProxy.ViewModes.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModes.View Then
                         ' A zero sibling discount, stored or from a missing line, is hidden in
                         ' View mode.
                         If Term5InvoiceLineID_SiblingDiscount = Nothing Then Return False
@@ -593,7 +593,7 @@ Partial Public Class GroupMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataProxy.ViewModes.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModes.View Then
                         ' Both Nothing and "" hide the multi discount type in View mode.
                         If Term5InvoiceLineID_MultiDiscountType = "" Then Return False
                         Return True
@@ -647,7 +647,7 @@ Partial Public Class GroupMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataProxy.ViewModes.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModes.View Then
                         ' A zero multi discount value, stored or from a missing line, is
                         ' hidden in View mode.
                         If Term5InvoiceLineID_MultiDiscountValue = Nothing Then Return False
@@ -701,7 +701,7 @@ Partial Public Class GroupMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataProxy.ViewModes.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModes.View Then
                         ' A zero multi discount is hidden in View mode.
                         If Term5InvoiceLineID_MultiDiscount = Nothing Then Return False
                         Return True
@@ -793,7 +793,7 @@ Partial Public Class GroupMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataProxy.ViewModes.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModes.View Then
                         ' A zero unit charge, stored or from a missing line, is hidden in View
                         ' mode.
                         If Term5InvoiceLineID_UnitCharge = Nothing Then Return False

@@ -16,7 +16,7 @@ Partial Public Class GroupMemberViewModel
    <VSEditor("tblDebtor", "AccountNo", MaxLength:=30)>
    Public ReadOnly Property Debtor_AccountNo() As String
        Get
-           If Xperios.Core.Bootstrapper.IsDesignMode Then Return "(AccountNo Value)"
+           If Bootstrapper.IsDesignMode Then Return "(AccountNo Value)"
            ' When Debtor_DebtorLK is Nothing, the null-conditional yields Nothing instead of
            ' throwing. Every caller must therefore accept a missing account number.
            Return Debtor_DebtorLK?.AccountNo
@@ -76,7 +76,7 @@ Partial Public Class GroupMemberViewModel
        Get
            ' "C" is a code the _Formatted switch knows, so the designer shows "Closed" instead of
            ' a blank.
-           If Xperios.Core.Bootstrapper.IsDesignMode Then Return "C"
+           If Bootstrapper.IsDesignMode Then Return "C"
            Return Debtor_DebtorLK?.DebtorStatus
        End Get
    End Property
@@ -226,7 +226,7 @@ Partial Public Class GroupMemberViewModel
        Get
            ' A non-null placeholder date keeps the field both visible and formatted in the
            ' designer.
-           If Xperios.Core.Bootstrapper.IsDesignMode Then Return CDate("01-Jan-2000")
+           If Bootstrapper.IsDesignMode Then Return CDate("01-Jan-2000")
            Return Debtor_DebtorLK?.DebtAllowanceDate
        End Get
    End Property
@@ -293,7 +293,7 @@ Partial Public Class GroupMemberViewModel
    <VSEditor("tblDebtor", "DebtAllowanceNotes", MaxLength:=4000)>
    Public ReadOnly Property Debtor_DebtAllowanceNotes() As String
        Get
-           If Xperios.Core.Bootstrapper.IsDesignMode Then Return "(DebtAllowanceNotes Value)"
+           If Bootstrapper.IsDesignMode Then Return "(DebtAllowanceNotes Value)"
            Return Debtor_DebtorLK?.DebtAllowanceNotes
        End Get
    End Property
@@ -342,7 +342,7 @@ Partial Public Class GroupMemberViewModel
        Get
            ' "A" maps to "On Application Or Offer" in _Formatted, so the designer shows a real
            ' option label.
-           If Xperios.Core.Bootstrapper.IsDesignMode Then Return "A"
+           If Bootstrapper.IsDesignMode Then Return "A"
            Return Debtor_DebtorLK?.InstallmentOption
        End Get
    End Property
@@ -459,7 +459,7 @@ Partial Public Class GroupMemberViewModel
    <VSEditor("tblDebtor", "DDSortCode", MaxLength:=8)>
    Public ReadOnly Property Debtor_DDSortCode() As String
        Get
-           If Xperios.Core.Bootstrapper.IsDesignMode Then Return "(DDSortCode Value)"
+           If Bootstrapper.IsDesignMode Then Return "(DDSortCode Value)"
            Return Debtor_DebtorLK?.DDSortCode
        End Get
    End Property
@@ -506,7 +506,7 @@ Partial Public Class GroupMemberViewModel
    <VSEditor("tblDebtor", "DDAccountNo", MaxLength:=8)>
    Public ReadOnly Property Debtor_DDAccountNo() As String
        Get
-           If Xperios.Core.Bootstrapper.IsDesignMode Then Return "(DDAccountNo Value)"
+           If Bootstrapper.IsDesignMode Then Return "(DDAccountNo Value)"
            Return Debtor_DebtorLK?.DDAccountNo
        End Get
    End Property
@@ -551,7 +551,7 @@ Partial Public Class GroupMemberViewModel
    <VSEditor("tblDebtor", "DDAccountName", MaxLength:=60)>
    Public ReadOnly Property Debtor_DDAccountName() As String
        Get
-           If Xperios.Core.Bootstrapper.IsDesignMode Then Return "(DDAccountName Value)"
+           If Bootstrapper.IsDesignMode Then Return "(DDAccountName Value)"
            Return Debtor_DebtorLK?.DDAccountName
        End Get
    End Property
@@ -598,7 +598,7 @@ Partial Public Class GroupMemberViewModel
        Get
            ' 1D instead of 0 lets the amount pass the non-zero test in _Visible and show a
            ' currency value in the designer.
-           If Xperios.Core.Bootstrapper.IsDesignMode Then Return 1D
+           If Bootstrapper.IsDesignMode Then Return 1D
            Return Debtor_DebtorLK?.DDAmount
        End Get
    End Property
@@ -664,7 +664,7 @@ Partial Public Class GroupMemberViewModel
    <VSEditor("tblDebtor", "DDRef", MaxLength:=50)>
    Public ReadOnly Property Debtor_DDRef() As String
        Get
-           If Xperios.Core.Bootstrapper.IsDesignMode Then Return "(DDRef Value)"
+           If Bootstrapper.IsDesignMode Then Return "(DDRef Value)"
            Return Debtor_DebtorLK?.DDRef
        End Get
    End Property
@@ -710,7 +710,7 @@ Partial Public Class GroupMemberViewModel
    <VSEditor("tblDebtor", "DDStartDate")>
    Public ReadOnly Property Debtor_DDStartDate() As Date?
        Get
-           If Xperios.Core.Bootstrapper.IsDesignMode Then Return CDate("01-Jan-2000")
+           If Bootstrapper.IsDesignMode Then Return CDate("01-Jan-2000")
            Return Debtor_DebtorLK?.DDStartDate
        End Get
    End Property
@@ -770,7 +770,7 @@ Partial Public Class GroupMemberViewModel
    <VSEditor("tblDebtor", "DDNextPaymentDate")>
    Public ReadOnly Property Debtor_DDNextPaymentDate() As Date?
        Get
-           If Xperios.Core.Bootstrapper.IsDesignMode Then Return CDate("01-Jan-2000")
+           If Bootstrapper.IsDesignMode Then Return CDate("01-Jan-2000")
            Return Debtor_DebtorLK?.DDNextPaymentDate
        End Get
    End Property
@@ -832,7 +832,7 @@ Partial Public Class GroupMemberViewModel
        Get
            ' A non-zero placeholder keeps the submitted amount visible in the designer under the
            ' zero test in _Visible.
-           If Xperios.Core.Bootstrapper.IsDesignMode Then Return 1D
+           If Bootstrapper.IsDesignMode Then Return 1D
            Return Debtor_DebtorLK?.DDSubmittedAmount
        End Get
    End Property
@@ -894,7 +894,7 @@ Partial Public Class GroupMemberViewModel
    <VSEditor("tblDebtor", "DDSubmittedDate")>
    Public ReadOnly Property Debtor_DDSubmittedDate() As Date?
        Get
-           If Xperios.Core.Bootstrapper.IsDesignMode Then Return CDate("01-Jan-2000")
+           If Bootstrapper.IsDesignMode Then Return CDate("01-Jan-2000")
            Return Debtor_DebtorLK?.DDSubmittedDate
        End Get
    End Property
@@ -952,7 +952,7 @@ Partial Public Class GroupMemberViewModel
    <VSEditor("tblDebtor", "GiftAidAgreementDate")>
    Public ReadOnly Property Debtor_GiftAidAgreementDate() As Date?
        Get
-           If Xperios.Core.Bootstrapper.IsDesignMode Then Return CDate("01-Jan-2000")
+           If Bootstrapper.IsDesignMode Then Return CDate("01-Jan-2000")
            Return Debtor_DebtorLK?.GiftAidAgreementDate
        End Get
    End Property

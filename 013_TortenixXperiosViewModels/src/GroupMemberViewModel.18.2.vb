@@ -12,7 +12,7 @@ Partial Public Class GroupMemberViewModel
         Get
             ' In design mode a fixed placeholder is shown and the applicant lookup is not read.
             ' Otherwise a missing lookup gives Nothing through the null-conditional.
-            Return If(Core.ViewModels.Bootstrapper.IsDesignMode, "(AuditionDsc Value)", InviteAuditionApplicant_AuditionApplicantLK?.AuditionDsc)
+            Return If(Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode, "(AuditionDsc Value)", InviteAuditionApplicant_AuditionApplicantLK?.AuditionDsc)
         End Get
     End Property
 
@@ -32,16 +32,16 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property InviteAuditionApplicant_AuditionDsc_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility(NameOf(InviteAuditionApplicant_AuditionDsc))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.No
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.No
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Yes
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Yes
                     Return true
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotEmpty
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotEmpty
                     ' NotEmpty hides the field only in View mode and only when it has no value; in
                     ' every other mode the field is shown. Any visibility value not listed here
                     ' hides the field.
                     Select Case ViewMode
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
                             ' In Visual Basic, Nothing = "" is True, so a missing lookup and a
                             ' null description both count as empty and hide the field.
                             Return If(InviteAuditionApplicant_AuditionDsc = "", False, True)
@@ -57,7 +57,7 @@ Partial Public Class GroupMemberViewModel
     <Core.VSEditor("tblAudition", "ServiceType")>
     Public ReadOnly Property InviteAuditionApplicant_ServiceType As System.Guid
         Get
-            Return If(Core.ViewModels.Bootstrapper.IsDesignMode, System.Guid.Parse("00000000-0000-0000-0000-000000000000"), InviteAuditionApplicant_AuditionApplicantLK?.ServiceType)
+            Return If(Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode, System.Guid.Parse("00000000-0000-0000-0000-000000000000"), InviteAuditionApplicant_AuditionApplicantLK?.ServiceType)
         End Get
     End Property
 
@@ -75,11 +75,11 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property InviteAuditionApplicant_ServiceType_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility(NameOf(InviteAuditionApplicant_ServiceType))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.No
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.No
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Yes
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Yes
                     Return true
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotEmpty
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotEmpty
                     ' ServiceType is a Guid and has no emptiness test, so under NotEmpty it is
                     ' shown in every mode.
                     Select Case ViewMode
@@ -95,7 +95,7 @@ Partial Public Class GroupMemberViewModel
     <Core.VSEditor("tblServiceType", "ServiceTypeDsc", MaxLength:=100)>
     Public ReadOnly Property InviteAuditionApplicant_ServiceTypeDsc As String
         Get
-            Return If(Core.ViewModels.Bootstrapper.IsDesignMode, "(ServiceTypeDsc Value)", InviteAuditionApplicant_AuditionApplicantLK?.ServiceTypeDsc)
+            Return If(Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode, "(ServiceTypeDsc Value)", InviteAuditionApplicant_AuditionApplicantLK?.ServiceTypeDsc)
         End Get
     End Property
 
@@ -115,13 +115,13 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property InviteAuditionApplicant_ServiceTypeDsc_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility(NameOf(InviteAuditionApplicant_ServiceTypeDsc))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.No
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.No
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Yes
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Yes
                     Return true
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotEmpty
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotEmpty
                     Select Case ViewMode
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
                             ' Through the Nothing = "" rule, a null or missing service type
                             ' description counts as empty.
                             Return If(InviteAuditionApplicant_ServiceTypeDsc = "", False, True)
@@ -137,7 +137,7 @@ Partial Public Class GroupMemberViewModel
     <Core.VSEditor("tblServiceType", "ServiceTypeCategory")>
     Public ReadOnly Property InviteAuditionApplicant_ServiceTypeCategory As Byte
         Get
-            Return If(Core.ViewModels.Bootstrapper.IsDesignMode, 1, InviteAuditionApplicant_AuditionApplicantLK?.ServiceTypeCategory)
+            Return If(Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode, 1, InviteAuditionApplicant_AuditionApplicantLK?.ServiceTypeCategory)
         End Get
     End Property
 
@@ -155,11 +155,11 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property InviteAuditionApplicant_ServiceTypeCategory_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility(NameOf(InviteAuditionApplicant_ServiceTypeCategory))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.No
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.No
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Yes
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Yes
                     Return true
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotEmpty
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotEmpty
                     Select Case ViewMode
                         ' The category has no emptiness test, so under NotEmpty it is shown in
                         ' every mode.
@@ -175,7 +175,7 @@ Partial Public Class GroupMemberViewModel
     <Core.VSEditor("tblAudition", "AcademicYear")>
     Public ReadOnly Property InviteAuditionApplicant_AcademicYear As System.Guid
         Get
-            Return If(Core.ViewModels.Bootstrapper.IsDesignMode, System.Guid.Parse("00000000-0000-0000-0000-000000000000"), InviteAuditionApplicant_AuditionApplicantLK?.AcademicYear)
+            Return If(Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode, System.Guid.Parse("00000000-0000-0000-0000-000000000000"), InviteAuditionApplicant_AuditionApplicantLK?.AcademicYear)
         End Get
     End Property
 
@@ -193,11 +193,11 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property InviteAuditionApplicant_AcademicYear_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility(NameOf(InviteAuditionApplicant_AcademicYear))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.No
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.No
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Yes
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Yes
                     Return true
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotEmpty
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotEmpty
                     Select Case ViewMode
                         ' AcademicYear is a Guid and has no emptiness test, so under NotEmpty it
                         ' is shown in every mode.
@@ -213,7 +213,7 @@ Partial Public Class GroupMemberViewModel
     <Core.VSEditor("tblContact", "FirstName", MaxLength:=30)>
     Public ReadOnly Property InviteAuditionApplicant_FirstName As String
         Get
-            Return If(Core.ViewModels.Bootstrapper.IsDesignMode, "(FirstName Value)", InviteAuditionApplicant_AuditionApplicantLK?.FirstName)
+            Return If(Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode, "(FirstName Value)", InviteAuditionApplicant_AuditionApplicantLK?.FirstName)
         End Get
     End Property
 
@@ -234,13 +234,13 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property InviteAuditionApplicant_FirstName_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility(NameOf(InviteAuditionApplicant_FirstName))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.No
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.No
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Yes
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Yes
                     Return true
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotEmpty
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotEmpty
                     Select Case ViewMode
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
                             ' An applicant first name that is Nothing is hidden in View mode.
                             Return If(InviteAuditionApplicant_FirstName = "", False, True)
                         Case Else
@@ -255,7 +255,7 @@ Partial Public Class GroupMemberViewModel
     <Core.VSEditor("tblContact", "LastName", MaxLength:=30)>
     Public ReadOnly Property InviteAuditionApplicant_LastName As String
         Get
-            Return If(Core.ViewModels.Bootstrapper.IsDesignMode, "(LastName Value)", InviteAuditionApplicant_AuditionApplicantLK?.LastName)
+            Return If(Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode, "(LastName Value)", InviteAuditionApplicant_AuditionApplicantLK?.LastName)
         End Get
     End Property
 
@@ -275,13 +275,13 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property InviteAuditionApplicant_LastName_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility(NameOf(InviteAuditionApplicant_LastName))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.No
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.No
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Yes
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Yes
                     Return true
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotEmpty
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotEmpty
                     Select Case ViewMode
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
                             ' An applicant last name that is Nothing is hidden in View mode.
                             Return If(InviteAuditionApplicant_LastName = "", False, True)
                         Case Else
@@ -296,7 +296,7 @@ Partial Public Class GroupMemberViewModel
     <Core.VSEditor("tblContact", "BlockAllCommunication")>
     Public ReadOnly Property InviteAuditionApplicant_BlockAllCommunication As Boolean
         Get
-            Return If(Core.ViewModels.Bootstrapper.IsDesignMode, False, InviteAuditionApplicant_AuditionApplicantLK?.BlockAllCommunication)
+            Return If(Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode, False, InviteAuditionApplicant_AuditionApplicantLK?.BlockAllCommunication)
         End Get
     End Property
 
@@ -314,11 +314,11 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property InviteAuditionApplicant_BlockAllCommunication_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility(NameOf(InviteAuditionApplicant_BlockAllCommunication))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.No
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.No
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Yes
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Yes
                     Return true
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotEmpty
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotEmpty
                     Select Case ViewMode
                         ' A Boolean has no empty state here, so under NotEmpty it is shown in
                         ' every mode.
@@ -338,7 +338,7 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property InviteAuditionApplicant_TransValue As Decimal
         Get
             ' The design value 1 makes the formatted text non-empty in the designer.
-            Return If(Core.ViewModels.Bootstrapper.IsDesignMode, 1, InviteAuditionApplicant_AuditionApplicantLK?.TransValue)
+            Return If(Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode, 1, InviteAuditionApplicant_AuditionApplicantLK?.TransValue)
         End Get
     End Property
 
@@ -370,13 +370,13 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property InviteAuditionApplicant_TransValue_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility(NameOf(InviteAuditionApplicant_TransValue))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.No
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.No
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Yes
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Yes
                     Return true
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotEmpty
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotEmpty
                     Select Case ViewMode
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
                             ' Zero counts as empty, so a zero amount is hidden in View mode under
                             ' NotEmpty.
                             Return If(InviteAuditionApplicant_TransValue = 0, False, True)
@@ -393,7 +393,7 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property InviteAuditionApplicant_PaidValue As Decimal
         Get
             ' The design value 1 makes the formatted text non-empty in the designer.
-            Return If(Core.ViewModels.Bootstrapper.IsDesignMode, 1, InviteAuditionApplicant_AuditionApplicantLK?.PaidValue)
+            Return If(Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode, 1, InviteAuditionApplicant_AuditionApplicantLK?.PaidValue)
         End Get
     End Property
 
@@ -423,13 +423,13 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property InviteAuditionApplicant_PaidValue_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility(NameOf(InviteAuditionApplicant_PaidValue))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.No
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.No
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Yes
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Yes
                     Return true
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotEmpty
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotEmpty
                     Select Case ViewMode
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
                             ' Zero counts as empty, so a paid value of 0 is hidden in View mode
                             ' under NotEmpty.
                             Return If(InviteAuditionApplicant_PaidValue = 0, False, True)
@@ -524,14 +524,14 @@ Partial Public Class GroupMemberViewModel
             ' the background load. Until the item is held, the string fields give Nothing. Design
             ' mode is checked first, and If evaluates only the branch it picks, so the designer
             ' never touches the lookup.
-            Return If(Core.ViewModels.Bootstrapper.IsDesignMode, "(DisplayName)", Booker_BookerLK?.DisplayName)
+            Return If(Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode, "(DisplayName)", Booker_BookerLK?.DisplayName)
         End Get
     End Property
 
     <Core.VSEditor("tblContact", "ContactName", MaxLength:=100)>
     Public ReadOnly Property Booker_ContactName As String
         Get
-            Return If(Core.ViewModels.Bootstrapper.IsDesignMode, "(ContactName Value)", Booker_BookerLK?.ContactName)
+            Return If(Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode, "(ContactName Value)", Booker_BookerLK?.ContactName)
         End Get
     End Property
 
@@ -549,13 +549,13 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property Booker_ContactName_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility(NameOf(Booker_ContactName))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.No
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.No
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Yes
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Yes
                     Return true
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotEmpty
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotEmpty
                     Select Case ViewMode
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
                             ' Through the Nothing = "" rule, a contact name not yet loaded counts
                             ' as empty and is hidden in View mode.
                             Return If(Booker_ContactName = "", False, True)
@@ -572,7 +572,7 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property Booker_Individual As Boolean
         Get
             ' In design mode this reads False without touching the lookup.
-            Return If(Core.ViewModels.Bootstrapper.IsDesignMode, False, Booker_BookerLK?.Individual)
+            Return If(Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode, False, Booker_BookerLK?.Individual)
         End Get
     End Property
 
@@ -590,11 +590,11 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property Booker_Individual_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility(NameOf(Booker_Individual))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.No
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.No
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Yes
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Yes
                     Return true
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotEmpty
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotEmpty
                     Select Case ViewMode
                         ' Individual is a Boolean with no empty state, so under NotEmpty it is
                         ' shown in every mode.
@@ -612,7 +612,7 @@ Partial Public Class GroupMemberViewModel
         Get
             ' The design value 1 is non-zero, so the field stays visible under NotEmpty in the
             ' designer.
-            Return If(Core.ViewModels.Bootstrapper.IsDesignMode, 1, Booker_BookerLK?.ContactCategory)
+            Return If(Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode, 1, Booker_BookerLK?.ContactCategory)
         End Get
     End Property
 
@@ -630,13 +630,13 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property Booker_ContactCategory_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility(NameOf(Booker_ContactCategory))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.No
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.No
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Yes
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Yes
                     Return true
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotEmpty
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotEmpty
                     Select Case ViewMode
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
                             ' A ContactCategory of 0 counts as empty and is hidden in View mode.
                             Return If(Booker_ContactCategory = 0, False, True)
                         Case Else
@@ -651,7 +651,7 @@ Partial Public Class GroupMemberViewModel
     <Core.VSEditor("tblContact", "Title", MaxLength:=10)>
     Public ReadOnly Property Booker_Title As String
         Get
-            Return If(Core.ViewModels.Bootstrapper.IsDesignMode, "(Title Value)", Booker_BookerLK?.Title)
+            Return If(Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode, "(Title Value)", Booker_BookerLK?.Title)
         End Get
     End Property
 
@@ -669,13 +669,13 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property Booker_Title_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility(NameOf(Booker_Title))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.No
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.No
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Yes
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Yes
                     Return true
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotEmpty
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotEmpty
                     Select Case ViewMode
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
                             ' A title that is Nothing, including one not yet loaded, counts as
                             ' empty here.
                             Return If(Booker_Title = "", False, True)
@@ -691,7 +691,7 @@ Partial Public Class GroupMemberViewModel
     <Core.VSEditor("tblContact", "FirstName", MaxLength:=30)>
     Public ReadOnly Property Booker_FirstName As String
         Get
-            Return If(Core.ViewModels.Bootstrapper.IsDesignMode, "(FirstName Value)", Booker_BookerLK?.FirstName)
+            Return If(Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode, "(FirstName Value)", Booker_BookerLK?.FirstName)
         End Get
     End Property
 
@@ -709,13 +709,13 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property Booker_FirstName_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility(NameOf(Booker_FirstName))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.No
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.No
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Yes
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Yes
                     Return true
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotEmpty
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotEmpty
                     Select Case ViewMode
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
                             ' A booker first name that is Nothing, including while the lookup is
                             ' still loading, is hidden in View mode.
                             Return If(Booker_FirstName = "", False, True)
@@ -731,7 +731,7 @@ Partial Public Class GroupMemberViewModel
     <Core.VSEditor("tblContact", "LastName", MaxLength:=30)>
     Public ReadOnly Property Booker_LastName As String
         Get
-            Return If(Core.ViewModels.Bootstrapper.IsDesignMode, "(LastName Value)", Booker_BookerLK?.LastName)
+            Return If(Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode, "(LastName Value)", Booker_BookerLK?.LastName)
         End Get
     End Property
 
@@ -749,13 +749,13 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property Booker_LastName_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility(NameOf(Booker_LastName))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.No
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.No
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Yes
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Yes
                     Return true
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotEmpty
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NotEmpty
                     Select Case ViewMode
-                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
+                        Case Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
                             ' A booker last name that is Nothing, including while the lookup is
                             ' still loading, is hidden in View mode.
                             Return If(Booker_LastName = "", False, True)
@@ -773,7 +773,7 @@ Partial Public Class GroupMemberViewModel
         Get
             ' This reads through Booker_BookerLK like the other booker fields, so it can start the
             ' background load and gives Nothing until the item is held.
-            Return If(Core.ViewModels.Bootstrapper.IsDesignMode, "(AddressLine1 Value)", Booker_BookerLK?.AddressLine1)
+            Return If(Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode, "(AddressLine1 Value)", Booker_BookerLK?.AddressLine1)
         End Get
     End Property
 

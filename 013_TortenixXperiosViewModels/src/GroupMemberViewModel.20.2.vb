@@ -74,7 +74,7 @@ Partial Public Class GroupMemberViewModel
             Select Case Me.UserCodeCheckVisibility("Bursary2_Archive")
                 ' The key passed to UserCodeCheckVisibility is a plain string. Renaming this
                 ' property leaves the key unchanged.
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NeverVisible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NeverVisible
                     'When never visible, no further processing is required
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.AlwaysVisible
@@ -134,7 +134,7 @@ Partial Public Class GroupMemberViewModel
             'Use a switch/case block around a call to UserCodeCheckVisibility,
             'put custom code around the standard responses to show/hide the control
             Select Case Me.UserCodeCheckVisibility("Debtor_InstallmentOption_MonthlyInstallments")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NeverVisible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NeverVisible
                     'When never visible, no further processing is required
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.AlwaysVisible
@@ -157,7 +157,7 @@ Partial Public Class GroupMemberViewModel
             'Use a switch/case block around a call to UserCodeCheckVisibility,
             'put custom code around the standard responses to show/hide the control
             Select Case Me.UserCodeCheckVisibility("Debtor_InstallmentOption_TermlyInstallments")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NeverVisible
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NeverVisible
                     'When never visible, no further processing is required
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.AlwaysVisible

@@ -21,7 +21,7 @@ Partial Public Class GroupMemberViewModel
                 ' is hidden only when the page is in View mode and the value is empty.
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     'Hide readonly fields with no value in View mode
-                    If Me.ViewMode = Tortenix.Xperios.Core.ModuleCore.ViewModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' VB string equality treats Nothing as equal to "", so a null reason
                         ' and a missing lookup record both hide the field here.
                         If Me.ProgressedFrom_Reason = "" Then
@@ -50,7 +50,7 @@ Partial Public Class GroupMemberViewModel
         Get
             ' In design mode no record is loaded, so a fixed placeholder date is returned to
             ' give the designer something to render.
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return CDate("01-Jan-2000")
             End If
             ' The null-conditional gives Nothing when no earlier membership is linked, so
@@ -91,7 +91,7 @@ Partial Public Class GroupMemberViewModel
                 ' The lookup key has no ProgressedFrom_ prefix, so this caption shares its
                 ' translation with the plain InviteAuditionSent field. The second argument is
                 ' the English text used when no translation exists.
-                text = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("InviteAuditionSent", "Invite Audition Sent")
+                text = XperiosLanguage.GetLanguageString("InviteAuditionSent", "Invite Audition Sent")
             End If
             Return text
         End Get
@@ -104,7 +104,7 @@ Partial Public Class GroupMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     'Hide readonly fields with no value in View mode
-                    If Me.ViewMode = Tortenix.Xperios.Core.ModuleCore.ViewModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' A date with no value counts as empty and is hidden in View mode.
                         ' Other modes still show the field.
                         If Me.ProgressedFrom_InviteAuditionSent.HasValue = False Then
@@ -126,7 +126,7 @@ Partial Public Class GroupMemberViewModel
         Get
             ' Design-mode placeholder. Because it has a value, HasValue is True and the field
             ' is not hidden by the empty rule in the designer.
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             End If
             ' An ID, not a display name. This field has no _Formatted property.
@@ -138,7 +138,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim text As String = ""
             If UserGetLabelDsc("ProgressedFrom_InviteAuditionApplicant", text) = False Then
-                text = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("InviteAuditionApplicant", "Invite Audition Applicant")
+                text = XperiosLanguage.GetLanguageString("InviteAuditionApplicant", "Invite Audition Applicant")
             End If
             Return text
         End Get
@@ -151,7 +151,7 @@ Partial Public Class GroupMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     'Hide readonly fields with no value in View mode
-                    If Me.ViewMode = Tortenix.Xperios.Core.ModuleCore.ViewModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' Empty means the nullable ID has no value, which includes the case
                         ' where no earlier membership is linked.
                         If Me.ProgressedFrom_InviteAuditionApplicant.HasValue = False Then
@@ -172,7 +172,7 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property ProgressedFrom_AuditionApprovedDate() As Nullable(Of Date)
         Get
             ' Same design-mode placeholder date as the other date fields.
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return CDate("01-Jan-2000")
             End If
             Return Me.ProgressedFrom_GroupMemberLK?.AuditionApprovedDate
@@ -199,7 +199,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim text As String = ""
             If UserGetLabelDsc("ProgressedFrom_AuditionApprovedDate", text) = False Then
-                text = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("AuditionApprovedDate", "Audition Approved Date")
+                text = XperiosLanguage.GetLanguageString("AuditionApprovedDate", "Audition Approved Date")
             End If
             Return text
         End Get
@@ -212,7 +212,7 @@ Partial Public Class GroupMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     'Hide readonly fields with no value in View mode
-                    If Me.ViewMode = Tortenix.Xperios.Core.ModuleCore.ViewModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' An empty approval date hides the field in View mode only.
                         If Me.ProgressedFrom_AuditionApprovedDate.HasValue = False Then
                             Return False
@@ -234,7 +234,7 @@ Partial Public Class GroupMemberViewModel
     <Tortenix.Xperios.Core.VSEditor("tblGroupMember", "Tags", MaxLength:=4000)>
     Public ReadOnly Property ProgressedFrom_Tags() As String
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 ' The placeholder text is not empty, so the field stays visible while
                 ' designing.
                 Return "(Tags Value)"
@@ -249,7 +249,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim text As String = ""
             If UserGetLabelDsc("ProgressedFrom_Tags", text) = False Then
-                text = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("Tags", "Tags")
+                text = XperiosLanguage.GetLanguageString("Tags", "Tags")
             End If
             Return text
         End Get
@@ -262,7 +262,7 @@ Partial Public Class GroupMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     'Hide readonly fields with no value in View mode
-                    If Me.ViewMode = Tortenix.Xperios.Core.ModuleCore.ViewModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' Nothing and "" both count as empty here, so an untagged record and a
                         ' missing link are hidden alike in View mode.
                         If Me.ProgressedFrom_Tags = "" Then
@@ -282,7 +282,7 @@ Partial Public Class GroupMemberViewModel
     <Tortenix.Xperios.Core.VSEditor("tblGroupMember", "AcademicYear")>
     Public ReadOnly Property ProgressedFrom_AcademicYear() As Nullable(Of Guid)
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 ' Design-mode placeholder. It has a value, so HasValue is True.
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             End If
@@ -295,7 +295,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim text As String = ""
             If UserGetLabelDsc("ProgressedFrom_AcademicYear", text) = False Then
-                text = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("AcademicYear", "Academic Year")
+                text = XperiosLanguage.GetLanguageString("AcademicYear", "Academic Year")
             End If
             Return text
         End Get
@@ -308,7 +308,7 @@ Partial Public Class GroupMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     'Hide readonly fields with no value in View mode
-                    If Me.ViewMode = Tortenix.Xperios.Core.ModuleCore.ViewModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' Hidden in View mode when no year is recorded.
                         If Me.ProgressedFrom_AcademicYear.HasValue = False Then
                             Return False
@@ -327,7 +327,7 @@ Partial Public Class GroupMemberViewModel
     <Tortenix.Xperios.Core.VSEditor("tblGroupMember", "OfferDate")>
     Public ReadOnly Property ProgressedFrom_OfferDate() As Nullable(Of Date)
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return CDate("01-Jan-2000")
             End If
             Return Me.ProgressedFrom_GroupMemberLK?.OfferDate
@@ -352,7 +352,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim text As String = ""
             If UserGetLabelDsc("ProgressedFrom_OfferDate", text) = False Then
-                text = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("OfferDate", "Offer Date")
+                text = XperiosLanguage.GetLanguageString("OfferDate", "Offer Date")
             End If
             Return text
         End Get
@@ -365,7 +365,7 @@ Partial Public Class GroupMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     'Hide readonly fields with no value in View mode
-                    If Me.ViewMode = Tortenix.Xperios.Core.ModuleCore.ViewModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' Hidden in View mode when no offer date is recorded.
                         If Me.ProgressedFrom_OfferDate.HasValue = False Then
                             Return False
@@ -388,7 +388,7 @@ Partial Public Class GroupMemberViewModel
     <Tortenix.Xperios.Core.VSEditor("tblGroupMember", "Term1InvoiceLineID")>
     Public ReadOnly Property ProgressedFrom_Term1InvoiceLineID() As Nullable(Of Guid)
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             End If
             Return Me.ProgressedFrom_GroupMemberLK?.Term1InvoiceLineID
@@ -401,7 +401,7 @@ Partial Public Class GroupMemberViewModel
             If UserGetLabelDsc("ProgressedFrom_Term1InvoiceLineID", text) = False Then
                 ' The English fallback spells out "Term 1", while the key keeps the column
                 ' name.
-                text = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("Term1InvoiceLineID", "Term 1 Invoice Line ID")
+                text = XperiosLanguage.GetLanguageString("Term1InvoiceLineID", "Term 1 Invoice Line ID")
             End If
             Return text
         End Get
@@ -414,7 +414,7 @@ Partial Public Class GroupMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     'Hide readonly fields with no value in View mode
-                    If Me.ViewMode = Tortenix.Xperios.Core.ModuleCore.ViewModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' Each term's line is checked on its own, so a pupil with only some
                         ' terms invoiced shows only those lines in View mode.
                         If Me.ProgressedFrom_Term1InvoiceLineID.HasValue = False Then
@@ -434,7 +434,7 @@ Partial Public Class GroupMemberViewModel
     <Tortenix.Xperios.Core.VSEditor("tblGroupMember", "Term2InvoiceLineID")>
     Public ReadOnly Property ProgressedFrom_Term2InvoiceLineID() As Nullable(Of Guid)
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             End If
             Return Me.ProgressedFrom_GroupMemberLK?.Term2InvoiceLineID
@@ -445,7 +445,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim text As String = ""
             If UserGetLabelDsc("ProgressedFrom_Term2InvoiceLineID", text) = False Then
-                text = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("Term2InvoiceLineID", "Term 2 Invoice Line ID")
+                text = XperiosLanguage.GetLanguageString("Term2InvoiceLineID", "Term 2 Invoice Line ID")
             End If
             Return text
         End Get
@@ -458,7 +458,7 @@ Partial Public Class GroupMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     'Hide readonly fields with no value in View mode
-                    If Me.ViewMode = Tortenix.Xperios.Core.ModuleCore.ViewModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         If Me.ProgressedFrom_Term2InvoiceLineID.HasValue = False Then
                             Return False
                         End If
@@ -476,7 +476,7 @@ Partial Public Class GroupMemberViewModel
     <Tortenix.Xperios.Core.VSEditor("tblGroupMember", "Term3InvoiceLineID")>
     Public ReadOnly Property ProgressedFrom_Term3InvoiceLineID() As Nullable(Of Guid)
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             End If
             Return Me.ProgressedFrom_GroupMemberLK?.Term3InvoiceLineID
@@ -487,7 +487,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim text As String = ""
             If UserGetLabelDsc("ProgressedFrom_Term3InvoiceLineID", text) = False Then
-                text = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("Term3InvoiceLineID", "Term 3 Invoice Line ID")
+                text = XperiosLanguage.GetLanguageString("Term3InvoiceLineID", "Term 3 Invoice Line ID")
             End If
             Return text
         End Get
@@ -500,7 +500,7 @@ Partial Public Class GroupMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     'Hide readonly fields with no value in View mode
-                    If Me.ViewMode = Tortenix.Xperios.Core.ModuleCore.ViewModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         If Me.ProgressedFrom_Term3InvoiceLineID.HasValue = False Then
                             Return False
                         End If
@@ -518,7 +518,7 @@ Partial Public Class GroupMemberViewModel
     <Tortenix.Xperios.Core.VSEditor("tblGroupMember", "Term4InvoiceLineID")>
     Public ReadOnly Property ProgressedFrom_Term4InvoiceLineID() As Nullable(Of Guid)
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             End If
             Return Me.ProgressedFrom_GroupMemberLK?.Term4InvoiceLineID
@@ -529,7 +529,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim text As String = ""
             If UserGetLabelDsc("ProgressedFrom_Term4InvoiceLineID", text) = False Then
-                text = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("Term4InvoiceLineID", "Term 4 Invoice Line ID")
+                text = XperiosLanguage.GetLanguageString("Term4InvoiceLineID", "Term 4 Invoice Line ID")
             End If
             Return text
         End Get
@@ -542,7 +542,7 @@ Partial Public Class GroupMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     'Hide readonly fields with no value in View mode
-                    If Me.ViewMode = Tortenix.Xperios.Core.ModuleCore.ViewModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         If Me.ProgressedFrom_Term4InvoiceLineID.HasValue = False Then
                             Return False
                         End If
@@ -560,7 +560,7 @@ Partial Public Class GroupMemberViewModel
     <Tortenix.Xperios.Core.VSEditor("tblGroupMember", "Term5InvoiceLineID")>
     Public ReadOnly Property ProgressedFrom_Term5InvoiceLineID() As Nullable(Of Guid)
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             End If
             Return Me.ProgressedFrom_GroupMemberLK?.Term5InvoiceLineID
@@ -571,7 +571,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim text As String = ""
             If UserGetLabelDsc("ProgressedFrom_Term5InvoiceLineID", text) = False Then
-                text = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("Term5InvoiceLineID", "Term 5 Invoice Line ID")
+                text = XperiosLanguage.GetLanguageString("Term5InvoiceLineID", "Term 5 Invoice Line ID")
             End If
             Return text
         End Get
@@ -584,7 +584,7 @@ Partial Public Class GroupMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     'Hide readonly fields with no value in View mode
-                    If Me.ViewMode = Tortenix.Xperios.Core.ModuleCore.ViewModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         If Me.ProgressedFrom_Term5InvoiceLineID.HasValue = False Then
                             Return False
                         End If
@@ -602,7 +602,7 @@ Partial Public Class GroupMemberViewModel
     <Tortenix.Xperios.Core.VSEditor("tblGroupMember", "Term6InvoiceLineID")>
     Public ReadOnly Property ProgressedFrom_Term6InvoiceLineID() As Nullable(Of Guid)
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             End If
             Return Me.ProgressedFrom_GroupMemberLK?.Term6InvoiceLineID
@@ -613,7 +613,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim text As String = ""
             If UserGetLabelDsc("ProgressedFrom_Term6InvoiceLineID", text) = False Then
-                text = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("Term6InvoiceLineID", "Term 6 Invoice Line ID")
+                text = XperiosLanguage.GetLanguageString("Term6InvoiceLineID", "Term 6 Invoice Line ID")
             End If
             Return text
         End Get
@@ -626,7 +626,7 @@ Partial Public Class GroupMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     'Hide readonly fields with no value in View mode
-                    If Me.ViewMode = Tortenix.Xperios.Core.ModuleCore.ViewModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         If Me.ProgressedFrom_Term6InvoiceLineID.HasValue = False Then
                             Return False
                         End If
@@ -648,7 +648,7 @@ Partial Public Class GroupMemberViewModel
     <Tortenix.Xperios.Core.VSEditor("tblGroupMember", "VATCode")>
     Public ReadOnly Property ProgressedFrom_VATCode() As Guid
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             End If
             ' The value comes through the same lookup as the other fields. The return type
@@ -663,7 +663,7 @@ Partial Public Class GroupMemberViewModel
             If UserGetLabelDsc("ProgressedFrom_VATCode", text) = False Then
                 ' The English fallback is "VATCode" with no space, unlike the other spaced
                 ' captions.
-                text = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("VATCode", "VATCode")
+                text = XperiosLanguage.GetLanguageString("VATCode", "VATCode")
             End If
             Return text
         End Get
@@ -678,7 +678,7 @@ Partial Public Class GroupMemberViewModel
                     ' Both this branch and the line after it return True, so with no override
                     ' the tax code shows in every mode. Only a user-code Hide removes it.
                     Select Case Me.ViewMode
-                        Case Tortenix.Xperios.Core.ModuleCore.ViewModeEnum.View : Return True
+                        Case TortenixCoreEnums.ViewModeEnum.View : Return True
                     End Select
 
                     Return True
@@ -697,7 +697,7 @@ Partial Public Class GroupMemberViewModel
     <Tortenix.Xperios.Core.VSEditor("tblGroup", "GroupDsc", MaxLength:=100)>
     Public ReadOnly Property ProgressedFrom_GroupDsc() As String
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 ' The placeholder text is not empty, so the designer shows the field.
                 Return "(GroupDsc Value)"
             End If
@@ -710,7 +710,7 @@ Partial Public Class GroupMemberViewModel
             Dim text As String = ""
             If UserGetLabelDsc("ProgressedFrom_GroupDsc", text) = False Then
                 ' The caption key is GroupDsc, but the English fallback is simply "Group".
-                text = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("GroupDsc", "Group")
+                text = XperiosLanguage.GetLanguageString("GroupDsc", "Group")
             End If
             Return text
         End Get
@@ -723,7 +723,7 @@ Partial Public Class GroupMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     'Hide readonly fields with no value in View mode
-                    If Me.ViewMode = Tortenix.Xperios.Core.ModuleCore.ViewModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' Nothing and "" both count as empty, so a group with no description
                         ' is hidden in View mode.
                         If Me.ProgressedFrom_GroupDsc = "" Then
@@ -746,7 +746,7 @@ Partial Public Class GroupMemberViewModel
     <Tortenix.Xperios.Core.VSEditor("tblGroup", "ServiceType")>
     Public ReadOnly Property ProgressedFrom_ServiceType() As Guid
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             End If
             ' The ID of the service type. The readable name is in
@@ -759,7 +759,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim text As String = ""
             If UserGetLabelDsc("ProgressedFrom_ServiceType", text) = False Then
-                text = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ServiceType", "Service Type")
+                text = XperiosLanguage.GetLanguageString("ServiceType", "Service Type")
             End If
             Return text
         End Get
@@ -774,7 +774,7 @@ Partial Public Class GroupMemberViewModel
                     ' The New branch and the line after it both return True, so with no
                     ' override this field shows in every mode.
                     Select Case Me.ViewMode
-                        Case Tortenix.Xperios.Core.ModuleCore.ViewModeEnum.New : Return True
+                        Case TortenixCoreEnums.ViewModeEnum.New : Return True
                     End Select
 
                     Return True
@@ -793,7 +793,7 @@ Partial Public Class GroupMemberViewModel
     <Tortenix.Xperios.Core.VSEditor("tblServiceType", "ServiceTypeDsc", MaxLength:=100)>
     Public ReadOnly Property ProgressedFrom_ServiceTypeDsc() As String
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "(ServiceTypeDsc Value)"
             End If
             Return Me.ProgressedFrom_GroupMemberLK?.ServiceTypeDsc
@@ -806,7 +806,7 @@ Partial Public Class GroupMemberViewModel
             If UserGetLabelDsc("ProgressedFrom_ServiceTypeDsc", text) = False Then
                 ' Its English fallback is "Service Type", the same as the ID field's caption,
                 ' so both can appear with one caption if both are visible.
-                text = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ServiceTypeDsc", "Service Type")
+                text = XperiosLanguage.GetLanguageString("ServiceTypeDsc", "Service Type")
             End If
             Return text
         End Get
@@ -819,7 +819,7 @@ Partial Public Class GroupMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     'Hide readonly fields with no value in View mode
-                    If Me.ViewMode = Tortenix.Xperios.Core.ModuleCore.ViewModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' Nothing and "" both count as empty, so a missing name hides the
                         ' field in View mode.
                         If Me.ProgressedFrom_ServiceTypeDsc = "" Then
@@ -842,7 +842,7 @@ Partial Public Class GroupMemberViewModel
     <Tortenix.Xperios.Core.VSEditor("tblServiceType", "ServiceTypeCategory")>
     Public ReadOnly Property ProgressedFrom_ServiceTypeCategory() As Byte
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return 1
             End If
             ' Read from the same lookup as the other fields.
@@ -854,7 +854,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim text As String = ""
             If UserGetLabelDsc("ProgressedFrom_ServiceTypeCategory", text) = False Then
-                text = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ServiceTypeCategory", "Service Type Category")
+                text = XperiosLanguage.GetLanguageString("ServiceTypeCategory", "Service Type Category")
             End If
             Return text
         End Get
@@ -869,7 +869,7 @@ Partial Public Class GroupMemberViewModel
                     ' As with the service type ID, every path through Notspecified returns
                     ' True.
                     Select Case Me.ViewMode
-                        Case Tortenix.Xperios.Core.ModuleCore.ViewModeEnum.New : Return True
+                        Case TortenixCoreEnums.ViewModeEnum.New : Return True
                     End Select
 
                     Return True
@@ -888,7 +888,7 @@ Partial Public Class GroupMemberViewModel
     <Tortenix.Xperios.Core.VSEditor("tblServiceType", "UseOfferProcess")>
     Public ReadOnly Property ProgressedFrom_UseOfferProcess() As Boolean
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return False
             End If
             ' Read from the same lookup as the other fields.

@@ -15,7 +15,7 @@ Public Partial Class GroupMemberViewModel
 	<Core.VSEditorAttribute("tblPupil", "Archive")>
 	Public ReadOnly Property PupilID_Archive As Boolean
 		Get
-			If Core.ViewModels.Bootstrapper.IsDesignMode = True Then Return False
+			If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode = True Then Return False
 			' If there is no pupil record, Archive reads False, so an unloaded pupil looks
 			' unarchived.
 			Return If(PupilID_PupilLK?.Archive, False)

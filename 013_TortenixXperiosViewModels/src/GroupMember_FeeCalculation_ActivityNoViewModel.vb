@@ -14,7 +14,7 @@ Partial Public Class GroupMember_FeeCalculation_ActivityNoViewModel
     Sub New(ByVal ParentCollection As GroupMember_FeeCalculation_ActivityNoViewModelCollection, ByVal Attach As Boolean)
         ' In design mode no parent is linked and nothing is attached, so ParentCollection returns
         ' Nothing there.
-        If Not Core.Bootstrapper.IsDesignMode Then
+        If Not Bootstrapper.IsDesignMode Then
             Me.ParentListCollection = ParentCollection
             Me.Attached = Attach
             ' ParentCollection casts ParentListCollection, so that field must be set first, as it
@@ -60,7 +60,7 @@ Partial Public Class GroupMember_FeeCalculation_ActivityNoViewModel
     Public Property AcademicYearNo As Integer
         Get
             ' Design mode returns a fixed sample value so the designer can render without a model.
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
                 ' Returning Nothing from an Integer property yields 0, so a missing model reads
@@ -138,7 +138,7 @@ Partial Public Class GroupMember_FeeCalculation_ActivityNoViewModel
     <Core.VSEditor("", "ActivityNo")>
     Public Property ActivityNo As Long
         Get
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
                 ' With no model this yields 0 as a Long.
@@ -199,7 +199,7 @@ Partial Public Class GroupMember_FeeCalculation_ActivityNoViewModel
     <Core.VSEditor("", "Debtor")>
     Public Property Debtor As Guid?
         Get
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
                 If Me.ItemModel Is Nothing Then Return Nothing
@@ -278,7 +278,7 @@ Partial Public Class GroupMember_FeeCalculation_ActivityNoViewModel
     <Core.VSEditor("tblServiceType", "MultiActivityAdultDiscount")>
     Public Property MultiActivityAdultDiscount As Single
         Get
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
                 If Me.ItemModel Is Nothing Then Return Nothing
@@ -344,7 +344,7 @@ Partial Public Class GroupMember_FeeCalculation_ActivityNoViewModel
     <Core.VSEditor("tblServiceType", "MultiActivityDiscountMaxNo")>
     Public Property MultiActivityDiscountMaxNo As Integer
         Get
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
                 If Me.ItemModel Is Nothing Then Return Nothing
@@ -404,7 +404,7 @@ Partial Public Class GroupMember_FeeCalculation_ActivityNoViewModel
     <Core.VSEditor("tblServiceType", "MultiActivityDiscountType", MaxLength:=1)>
     Public Property MultiActivityDiscountType As String
         Get
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "(MultiActivityDiscountType Value)"
             Else
                 If Me.ItemModel Is Nothing Then Return Nothing
@@ -479,7 +479,7 @@ Partial Public Class GroupMember_FeeCalculation_ActivityNoViewModel
     <Core.VSEditor("tblServiceType", "MultiActivityDiscountValue")>
     Public Property MultiActivityDiscountValue As Single
         Get
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
                 If Me.ItemModel Is Nothing Then Return Nothing
@@ -558,7 +558,7 @@ Partial Public Class GroupMember_FeeCalculation_ActivityNoViewModel
     <Core.VSEditor("tblGroupMember", "StartDate")>
     Public Property StartDate As Date?
         Get
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "01-Jan-2000"
             Else
                 If Me.ItemModel Is Nothing Then Return Nothing

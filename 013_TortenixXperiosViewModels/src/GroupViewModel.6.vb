@@ -69,7 +69,7 @@ Partial Public Class GroupViewModel
             'Check default format Overide                
             If Not UserGetLabelDsc("ActivityRate_ContactTimeBand2Duration", mResult) Then
                 '* actual default code
-                mResult = Core.XperiosLanguage.GetLanguageString("ContactTimeBand2Duration", "Band 2 Duration")
+                mResult = XperiosLanguage.GetLanguageString("ContactTimeBand2Duration", "Band 2 Duration")
             End If
 
             Return mResult
@@ -135,7 +135,7 @@ Partial Public Class GroupViewModel
             'Check default format Overide                
             If Not UserGetLabelDsc("ActivityRate_OfferInstallments", mResult) Then
                 '* actual default code
-                mResult = Core.XperiosLanguage.GetLanguageString("OfferInstallments", "Offer Installments")
+                mResult = XperiosLanguage.GetLanguageString("OfferInstallments", "Offer Installments")
             End If
 
             Return mResult
@@ -230,7 +230,7 @@ Partial Public Class GroupViewModel
             'Check default format Overide                
             If Not UserGetLabelDsc("ActivityRate_FreePeriods", mResult) Then
                 '* actual default code
-                mResult = Core.XperiosLanguage.GetLanguageString("FreePeriods", "Free Periods")
+                mResult = XperiosLanguage.GetLanguageString("FreePeriods", "Free Periods")
             End If
 
             Return mResult
@@ -378,7 +378,7 @@ Partial Public Class GroupViewModel
             'Check default format Overide                
             If Not UserGetLabelDsc("ActivityRate_OfferTermBreakStart", mResult) Then
                 '* actual default code
-                mResult = Core.XperiosLanguage.GetLanguageString("OfferTermBreakStart", "Offer Term Break Start")
+                mResult = XperiosLanguage.GetLanguageString("OfferTermBreakStart", "Offer Term Break Start")
             End If
 
             Return mResult
@@ -433,7 +433,7 @@ Partial Public Class GroupViewModel
             'Check default format Overide                
             If Not UserGetLabelDsc("ActivityRate_OfferDelivery", mResult) Then
                 '* actual default code
-                mResult = Core.XperiosLanguage.GetLanguageString("OfferDelivery", "Offer Delivery")
+                mResult = XperiosLanguage.GetLanguageString("OfferDelivery", "Offer Delivery")
             End If
 
             Return mResult
@@ -487,7 +487,7 @@ Partial Public Class GroupViewModel
             'Check default format Overide                
             If Not UserGetLabelDsc("ActivityRate_RequestDeposit", mResult) Then
                 '* actual default code
-                mResult = Core.XperiosLanguage.GetLanguageString("RequestDeposit", "Request Deposit")
+                mResult = XperiosLanguage.GetLanguageString("RequestDeposit", "Request Deposit")
             End If
 
             Return mResult
@@ -562,7 +562,7 @@ Partial Public Class GroupViewModel
             'Check default format Overide                
             If Not UserGetLabelDsc("ActivityRate_DiscountIfPupilInCentreTuition", mResult) Then
                 '* actual default code
-                mResult = Core.XperiosLanguage.GetLanguageString("DiscountIfPupilInCentreTuition", "Discount If Pupil In Centre Tuition")
+                mResult = XperiosLanguage.GetLanguageString("DiscountIfPupilInCentreTuition", "Discount If Pupil In Centre Tuition")
             End If
 
             Return mResult
@@ -642,7 +642,7 @@ Partial Public Class GroupViewModel
             'Check default format Overide                
             If Not UserGetLabelDsc("ActivityRate_DiscountIfPupilInDirectSchoolTuition", mResult) Then
                 '* actual default code
-                mResult = Core.XperiosLanguage.GetLanguageString("DiscountIfPupilInDirectSchoolTuition", "Discount If Pupil In Direct School Tuition")
+                mResult = XperiosLanguage.GetLanguageString("DiscountIfPupilInDirectSchoolTuition", "Discount If Pupil In Direct School Tuition")
             End If
 
             Return mResult
@@ -722,7 +722,7 @@ Partial Public Class GroupViewModel
             'Check default format Overide                
             If Not UserGetLabelDsc("ActivityRate_DiscountIfPupilInIndirectSchoolTuition", mResult) Then
                 '* actual default code
-                mResult = Core.XperiosLanguage.GetLanguageString("DiscountIfPupilInIndirectSchoolTuition", "Discount If Pupil In Indirect School Tuition")
+                mResult = XperiosLanguage.GetLanguageString("DiscountIfPupilInIndirectSchoolTuition", "Discount If Pupil In Indirect School Tuition")
             End If
 
             Return mResult
@@ -801,7 +801,7 @@ Partial Public Class GroupViewModel
             'Check default format Overide                
             If Not UserGetLabelDsc("ActivityRate_DiscountIfPupilInGroup", mResult) Then
                 '* actual default code
-                mResult = Core.XperiosLanguage.GetLanguageString("DiscountIfPupilInGroup", "Discount If Pupil In Group")
+                mResult = XperiosLanguage.GetLanguageString("DiscountIfPupilInGroup", "Discount If Pupil In Group")
             End If
 
             Return mResult
@@ -891,7 +891,7 @@ Partial Public Class GroupViewModel
             'Check default format Overide                
             If Not UserGetLabelDsc("ActivityRate_BillingMethod", mResult) Then
                 '* actual default code
-                mResult = Core.XperiosLanguage.GetLanguageString("BillingMethod", "Billing Method")
+                mResult = XperiosLanguage.GetLanguageString("BillingMethod", "Billing Method")
             End If
 
             Return mResult
@@ -980,7 +980,7 @@ Partial Public Class GroupViewModel
             'Check default format Overide                
             If Not UserGetLabelDsc("ActivityRate_Archive", mResult) Then
                 '* actual default code
-                mResult = Core.XperiosLanguage.GetLanguageString("Archive", "Archive")
+                mResult = XperiosLanguage.GetLanguageString("Archive", "Archive")
             End If
 
             Return mResult
@@ -1046,7 +1046,7 @@ Partial Public Class GroupViewModel
             'Check default format Overide                
             If Not UserGetLabelDsc("ActivitySection_ActivitySectionDsc", mResult) Then
                 '* actual default code
-                mResult = Core.XperiosLanguage.GetLanguageString("ActivitySectionDsc", "Activity Section")
+                mResult = XperiosLanguage.GetLanguageString("ActivitySectionDsc", "Activity Section")
             End If
 
             Return mResult
@@ -1106,7 +1106,7 @@ Partial Public Class GroupViewModel
             'Check default format Overide                
             If Not UserGetLabelDsc("ActivitySection_ActivitySectionNarrative", mResult) Then
                 '* actual default code
-                mResult = Core.XperiosLanguage.GetLanguageString("ActivitySectionNarrative", "Activity Section Narrative")
+                mResult = XperiosLanguage.GetLanguageString("ActivitySectionNarrative", "Activity Section Narrative")
             End If
 
             Return mResult
@@ -1148,7 +1148,7 @@ Partial Public Class GroupViewModel
             'Check default format Overide                
             If Not UserGetLabelDsc("ActivitySection_Archive", mResult) Then
                 '* actual default code
-                mResult = Core.XperiosLanguage.GetLanguageString("Archive", "Archive")
+                mResult = XperiosLanguage.GetLanguageString("Archive", "Archive")
             End If
 
             Return mResult
@@ -1209,7 +1209,7 @@ Partial Public Class GroupViewModel
             'Check default format Overide                
             If Not UserGetLabelDsc("CentreID_ContactName", mResult) Then
                 '* actual default code
-                mResult = Core.XperiosLanguage.GetLanguageString("ContactName", "Contact Name")
+                mResult = XperiosLanguage.GetLanguageString("ContactName", "Contact Name")
             End If
 
             Return mResult
@@ -1276,7 +1276,7 @@ Partial Public Class GroupViewModel
             'Check default format Overide                
             If Not UserGetLabelDsc("CentreID_Area", mResult) Then
                 '* actual default code
-                mResult = Core.XperiosLanguage.GetLanguageString("Area", "Area")
+                mResult = XperiosLanguage.GetLanguageString("Area", "Area")
             End If
 
             Return mResult

@@ -225,7 +225,7 @@ Partial Public Class GroupViewModel
 			' UserGetLabelDsc returns False when there is no per-user caption. The caption
 			' then comes from the language table under the bare key "AllowTeacherToView", with
 			' the English text as the fallback.
-			If UserGetLabelDsc("AdditionalInformationForm_AllowTeacherToView", SS) = False Then SS = Xperios.XperiosLanguage.GetLanguageString("AllowTeacherToView", "Allow Teacher To View")
+			If UserGetLabelDsc("AdditionalInformationForm_AllowTeacherToView", SS) = False Then SS = XperiosLanguage.GetLanguageString("AllowTeacherToView", "Allow Teacher To View")
 			Return SS
 		End Get
 	End Property
@@ -262,7 +262,7 @@ Partial Public Class GroupViewModel
 			' The language key "Archive" is also used by ReportDiscipline_Archive_Label, so
 			' changing its translation changes both captions. Only a per-user caption, looked
 			' up by the prefixed name, can tell them apart.
-			If UserGetLabelDsc("AdditionalInformationForm_Archive", SS) = False Then SS = Xperios.XperiosLanguage.GetLanguageString("Archive", "Archive")
+			If UserGetLabelDsc("AdditionalInformationForm_Archive", SS) = False Then SS = XperiosLanguage.GetLanguageString("Archive", "Archive")
 			Return SS
 		End Get
 	End Property
@@ -311,7 +311,7 @@ Partial Public Class GroupViewModel
 			Dim SS As String = ""
 			' The language key is DisciplineDsc, but the fallback English caption is only
 			' "Discipline".
-			If UserGetLabelDsc("ReportDiscipline_DisciplineDsc", SS) = False Then SS = Xperios.XperiosLanguage.GetLanguageString("DisciplineDsc", "Discipline")
+			If UserGetLabelDsc("ReportDiscipline_DisciplineDsc", SS) = False Then SS = XperiosLanguage.GetLanguageString("DisciplineDsc", "Discipline")
 			Return SS
 		End Get
 	End Property
@@ -354,7 +354,7 @@ Partial Public Class GroupViewModel
 	Public ReadOnly Property ReportDiscipline_Archive_Label As String
 		Get
 			Dim SS As String = ""
-			If UserGetLabelDsc("ReportDiscipline_Archive", SS) = False Then SS = Xperios.XperiosLanguage.GetLanguageString("Archive", "Archive")
+			If UserGetLabelDsc("ReportDiscipline_Archive", SS) = False Then SS = XperiosLanguage.GetLanguageString("Archive", "Archive")
 			Return SS
 		End Get
 	End Property
@@ -400,7 +400,7 @@ Partial Public Class GroupViewModel
 	Public ReadOnly Property ServiceType_ServiceTypeDsc_Label As String
 		Get
 			Dim SS As String = ""
-			If UserGetLabelDsc("ServiceType_ServiceTypeDsc", SS) = False Then SS = Xperios.XperiosLanguage.GetLanguageString("ServiceTypeDsc", "Service Type")
+			If UserGetLabelDsc("ServiceType_ServiceTypeDsc", SS) = False Then SS = XperiosLanguage.GetLanguageString("ServiceTypeDsc", "Service Type")
 			Return SS
 		End Get
 	End Property
@@ -451,7 +451,7 @@ Partial Public Class GroupViewModel
 	Public ReadOnly Property ServiceType_ServiceTypeTitle_Label As String
 		Get
 			Dim SS As String = ""
-			If UserGetLabelDsc("ServiceType_ServiceTypeTitle", SS) = False Then SS = Xperios.XperiosLanguage.GetLanguageString("ServiceTypeTitle", "Service Type Title")
+			If UserGetLabelDsc("ServiceType_ServiceTypeTitle", SS) = False Then SS = XperiosLanguage.GetLanguageString("ServiceTypeTitle", "Service Type Title")
 			Return SS
 		End Get
 	End Property
@@ -499,7 +499,7 @@ Partial Public Class GroupViewModel
 	Public ReadOnly Property ServiceType_ServiceTypeSubTitle_Label As String
 		Get
 			Dim SS As String = ""
-			If UserGetLabelDsc("ServiceType_ServiceTypeSubTitle", SS) = False Then SS = Xperios.XperiosLanguage.GetLanguageString("ServiceTypeSubTitle", "Service Type Sub Title")
+			If UserGetLabelDsc("ServiceType_ServiceTypeSubTitle", SS) = False Then SS = XperiosLanguage.GetLanguageString("ServiceTypeSubTitle", "Service Type Sub Title")
 			Return SS
 		End Get
 	End Property
@@ -559,7 +559,7 @@ Partial Public Class GroupViewModel
 	Public ReadOnly Property ServiceType_ServiceTypeCategory_Label As String
 		Get
 			Dim SS As String = ""
-			If UserGetLabelDsc("ServiceType_ServiceTypeCategory", SS) = False Then SS = Xperios.XperiosLanguage.GetLanguageString("ServiceTypeCategory", "Service Type Category")
+			If UserGetLabelDsc("ServiceType_ServiceTypeCategory", SS) = False Then SS = XperiosLanguage.GetLanguageString("ServiceTypeCategory", "Service Type Category")
 			Return SS
 		End Get
 	End Property
@@ -607,7 +607,7 @@ Partial Public Class GroupViewModel
 			Dim SS As String = ""
 			' The fallback English caption drops "Dsc" and reads "Service Type Full", while
 			' the language key keeps ServiceTypeFullDsc.
-			If UserGetLabelDsc("ServiceType_ServiceTypeFullDsc", SS) = False Then SS = Xperios.XperiosLanguage.GetLanguageString("ServiceTypeFullDsc", "Service Type Full")
+			If UserGetLabelDsc("ServiceType_ServiceTypeFullDsc", SS) = False Then SS = XperiosLanguage.GetLanguageString("ServiceTypeFullDsc", "Service Type Full")
 			Return SS
 		End Get
 	End Property
@@ -654,7 +654,7 @@ Partial Public Class GroupViewModel
 	Public ReadOnly Property ServiceType_LedgerCode_Label As String
 		Get
 			Dim SS As String = ""
-			If UserGetLabelDsc("ServiceType_LedgerCode", SS) = False Then SS = Xperios.XperiosLanguage.GetLanguageString("LedgerCode", "Ledger Code")
+			If UserGetLabelDsc("ServiceType_LedgerCode", SS) = False Then SS = XperiosLanguage.GetLanguageString("LedgerCode", "Ledger Code")
 			Return SS
 		End Get
 	End Property
@@ -696,7 +696,7 @@ Partial Public Class GroupViewModel
 	Public ReadOnly Property ServiceType_Department_Label As String
 		Get
 			Dim SS As String = ""
-			If UserGetLabelDsc("ServiceType_Department", SS) = False Then SS = Xperios.XperiosLanguage.GetLanguageString("Department", "Department")
+			If UserGetLabelDsc("ServiceType_Department", SS) = False Then SS = XperiosLanguage.GetLanguageString("Department", "Department")
 			Return SS
 		End Get
 	End Property
@@ -745,7 +745,7 @@ Partial Public Class GroupViewModel
 	Public ReadOnly Property ServiceType_TermsAndConditionsURL_Label As String
 		Get
 			Dim SS As String = ""
-			If UserGetLabelDsc("ServiceType_TermsAndConditionsURL", SS) = False Then SS = Xperios.XperiosLanguage.GetLanguageString("TermsAndConditionsURL", "Terms And Conditions URL")
+			If UserGetLabelDsc("ServiceType_TermsAndConditionsURL", SS) = False Then SS = XperiosLanguage.GetLanguageString("TermsAndConditionsURL", "Terms And Conditions URL")
 			Return SS
 		End Get
 	End Property
@@ -794,7 +794,7 @@ Partial Public Class GroupViewModel
 	Public ReadOnly Property ServiceType_TermsAndConditions_Label As String
 		Get
 			Dim SS As String = ""
-			If UserGetLabelDsc("ServiceType_TermsAndConditions", SS) = False Then SS = Xperios.XperiosLanguage.GetLanguageString("TermsAndConditions", "Terms And Conditions")
+			If UserGetLabelDsc("ServiceType_TermsAndConditions", SS) = False Then SS = XperiosLanguage.GetLanguageString("TermsAndConditions", "Terms And Conditions")
 			Return SS
 		End Get
 	End Property
@@ -841,7 +841,7 @@ Partial Public Class GroupViewModel
 	Public ReadOnly Property ServiceType_FromEmail_Label As String
 		Get
 			Dim SS As String = ""
-			If UserGetLabelDsc("ServiceType_FromEmail", SS) = False Then SS = Xperios.XperiosLanguage.GetLanguageString("FromEmail", "From Email")
+			If UserGetLabelDsc("ServiceType_FromEmail", SS) = False Then SS = XperiosLanguage.GetLanguageString("FromEmail", "From Email")
 			Return SS
 		End Get
 	End Property
@@ -890,7 +890,7 @@ Partial Public Class GroupViewModel
 	Public ReadOnly Property ServiceType_ReplyEmail_Label As String
 		Get
 			Dim SS As String = ""
-			If UserGetLabelDsc("ServiceType_ReplyEmail", SS) = False Then SS = Xperios.XperiosLanguage.GetLanguageString("ReplyEmail", "Reply Email")
+			If UserGetLabelDsc("ServiceType_ReplyEmail", SS) = False Then SS = XperiosLanguage.GetLanguageString("ReplyEmail", "Reply Email")
 			Return SS
 		End Get
 	End Property
@@ -937,7 +937,7 @@ Partial Public Class GroupViewModel
 	Public ReadOnly Property ServiceType_EnquiryTelNo_Label As String
 		Get
 			Dim SS As String = ""
-			If UserGetLabelDsc("ServiceType_EnquiryTelNo", SS) = False Then SS = Xperios.XperiosLanguage.GetLanguageString("EnquiryTelNo", "Enquiry Tel No")
+			If UserGetLabelDsc("ServiceType_EnquiryTelNo", SS) = False Then SS = XperiosLanguage.GetLanguageString("EnquiryTelNo", "Enquiry Tel No")
 			Return SS
 		End Get
 	End Property

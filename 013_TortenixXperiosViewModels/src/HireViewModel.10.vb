@@ -21,11 +21,11 @@ Partial Public Class HireViewModel
                     ' This rule has no emptiness test. With no user setting, the field is visible
                     ' in every view mode, including Add.
                     Select Case ViewMode
-                        Case Tortenix.Xperios.Core.ViewModeEnum.Add
+                        Case TortenixCoreEnums.ViewModeEnum.Add
                             Return True
-                        Case Tortenix.Xperios.Core.ViewModeEnum.Edit
+                        Case TortenixCoreEnums.ViewModeEnum.Edit
                             Return True
-                        Case Tortenix.Xperios.Core.ViewModeEnum.Browse
+                        Case TortenixCoreEnums.ViewModeEnum.Browse
                             Return True
                         Case Else
                             ' View modes other than Add, Edit and Browse also show the field.
@@ -51,7 +51,7 @@ Partial Public Class HireViewModel
         Get
             ' The design-mode check runs before the LK is touched, so the designer needs no loaded
             ' data. Every value getter in this region uses the same order.
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             End If
 
@@ -89,11 +89,11 @@ Partial Public Class HireViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.Core.ViewModeEnum.Add
+                        Case TortenixCoreEnums.ViewModeEnum.Add
                             Return True
-                        Case Tortenix.Xperios.Core.ViewModeEnum.Edit
+                        Case TortenixCoreEnums.ViewModeEnum.Edit
                             Return True
-                        Case Tortenix.Xperios.Core.ViewModeEnum.Browse
+                        Case TortenixCoreEnums.ViewModeEnum.Browse
                             Return True
                         Case Else
                             Return True
@@ -114,7 +114,7 @@ Partial Public Class HireViewModel
     <VSEditor("tblDLInvoiceLine", "TransLineNo")>
     Public ReadOnly Property Term1InvoiceLineID_TransLineNo As Int32
         Get
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 ' Non-zero, so the Add-mode zero check in the Visible property keeps the field
                 ' visible at design time.
                 Return 1
@@ -151,16 +151,16 @@ Partial Public Class HireViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.Core.ViewModeEnum.Add
+                        Case TortenixCoreEnums.ViewModeEnum.Add
                             ' In Add mode, a line number of 0 hides the field. Any other number
                             ' shows it.
                             If Me.Term1InvoiceLineID_TransLineNo = 0 Then
                                 Return False
                             End If
                             Return True
-                        Case Tortenix.Xperios.Core.ViewModeEnum.Edit
+                        Case TortenixCoreEnums.ViewModeEnum.Edit
                             Return True
-                        Case Tortenix.Xperios.Core.ViewModeEnum.Browse
+                        Case TortenixCoreEnums.ViewModeEnum.Browse
                             Return True
                         Case Else
                             Return True
@@ -179,7 +179,7 @@ Partial Public Class HireViewModel
     <VSEditor("tblDLInvoiceLine", "VATCode")>
     Public ReadOnly Property Term1InvoiceLineID_VATCode As Guid
         Get
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             End If
 
@@ -209,11 +209,11 @@ Partial Public Class HireViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.Core.ViewModeEnum.Add
+                        Case TortenixCoreEnums.ViewModeEnum.Add
                             Return True
-                        Case Tortenix.Xperios.Core.ViewModeEnum.Edit
+                        Case TortenixCoreEnums.ViewModeEnum.Edit
                             Return True
-                        Case Tortenix.Xperios.Core.ViewModeEnum.Browse
+                        Case TortenixCoreEnums.ViewModeEnum.Browse
                             Return True
                         Case Else
                             Return True
@@ -232,7 +232,7 @@ Partial Public Class HireViewModel
     <VSEditor("tblDLInvoiceLine", "VATRate")>
     Public ReadOnly Property Term1InvoiceLineID_VATRate As Decimal
         Get
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 ' Non-zero, so the placeholder is not hidden by the Add-mode zero check.
                 Return 1
             End If
@@ -275,7 +275,7 @@ Partial Public Class HireViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.Core.ViewModeEnum.Add
+                        Case TortenixCoreEnums.ViewModeEnum.Add
                             ' A VAT rate of exactly 0 is hidden in Add mode, the same as a missing
                             ' LK that produced 0. A Decimal cannot tell the two apart. Edit and
                             ' Browse always show it.
@@ -283,9 +283,9 @@ Partial Public Class HireViewModel
                                 Return False
                             End If
                             Return True
-                        Case Tortenix.Xperios.Core.ViewModeEnum.Edit
+                        Case TortenixCoreEnums.ViewModeEnum.Edit
                             Return True
-                        Case Tortenix.Xperios.Core.ViewModeEnum.Browse
+                        Case TortenixCoreEnums.ViewModeEnum.Browse
                             Return True
                         Case Else
                             Return True
@@ -304,7 +304,7 @@ Partial Public Class HireViewModel
     <VSEditor("tblDLInvoiceLine", "Cost")>
     Public ReadOnly Property Term1InvoiceLineID_Cost As Decimal
         Get
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 ' Non-zero, so the Add-mode zero check does not hide the placeholder in the
                 ' designer.
                 Return 1
@@ -349,16 +349,16 @@ Partial Public Class HireViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.Core.ViewModeEnum.Add
+                        Case TortenixCoreEnums.ViewModeEnum.Add
                             ' In Add mode, a cost of 0 counts as empty and hides the field. Any
                             ' non-zero value shows it, including a negative one.
                             If Me.Term1InvoiceLineID_Cost = 0 Then
                                 Return False
                             End If
                             Return True
-                        Case Tortenix.Xperios.Core.ViewModeEnum.Edit
+                        Case TortenixCoreEnums.ViewModeEnum.Edit
                             Return True
-                        Case Tortenix.Xperios.Core.ViewModeEnum.Browse
+                        Case TortenixCoreEnums.ViewModeEnum.Browse
                             Return True
                         Case Else
                             Return True
@@ -379,7 +379,7 @@ Partial Public Class HireViewModel
         Get
             ' Returns a value rather than Nothing, so the Add-mode Nothing check passes and the
             ' field is visible at design time.
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             End If
 
@@ -408,16 +408,16 @@ Partial Public Class HireViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.Core.ViewModeEnum.Add
+                        Case TortenixCoreEnums.ViewModeEnum.Add
                             ' Nothing hides the field in Add mode, whether the reference is unset
                             ' or the LK is missing. Edit and Browse show it regardless.
                             If Me.Term1InvoiceLineID_Subsidy Is Nothing Then
                                 Return False
                             End If
                             Return True
-                        Case Tortenix.Xperios.Core.ViewModeEnum.Edit
+                        Case TortenixCoreEnums.ViewModeEnum.Edit
                             Return True
-                        Case Tortenix.Xperios.Core.ViewModeEnum.Browse
+                        Case TortenixCoreEnums.ViewModeEnum.Browse
                             Return True
                         Case Else
                             Return True
@@ -436,7 +436,7 @@ Partial Public Class HireViewModel
     <VSEditor("tblDLInvoiceLine", "SubsidyAmt")>
     Public ReadOnly Property Term1InvoiceLineID_SubsidyAmt As Decimal
         Get
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return 1
             End If
 
@@ -475,7 +475,7 @@ Partial Public Class HireViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.Core.ViewModeEnum.Add
+                        Case TortenixCoreEnums.ViewModeEnum.Add
                             ' This check is independent of Subsidy. In Add mode, a line with a
                             ' subsidy reference but an amount of 0 shows the reference and hides
                             ' the amount.
@@ -483,9 +483,9 @@ Partial Public Class HireViewModel
                                 Return False
                             End If
                             Return True
-                        Case Tortenix.Xperios.Core.ViewModeEnum.Edit
+                        Case TortenixCoreEnums.ViewModeEnum.Edit
                             Return True
-                        Case Tortenix.Xperios.Core.ViewModeEnum.Browse
+                        Case TortenixCoreEnums.ViewModeEnum.Browse
                             Return True
                         Case Else
                             Return True
@@ -504,7 +504,7 @@ Partial Public Class HireViewModel
     <VSEditor("tblDLInvoiceLine", "SubsidyTransLineID")>
     Public ReadOnly Property Term1InvoiceLineID_SubsidyTransLineID As Guid?
         Get
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             End If
 
@@ -531,16 +531,16 @@ Partial Public Class HireViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.Core.ViewModeEnum.Add
+                        Case TortenixCoreEnums.ViewModeEnum.Add
                             ' An unset subsidy transaction line hides this field in Add mode, even
                             ' when Subsidy itself is set and shown.
                             If Me.Term1InvoiceLineID_SubsidyTransLineID Is Nothing Then
                                 Return False
                             End If
                             Return True
-                        Case Tortenix.Xperios.Core.ViewModeEnum.Edit
+                        Case TortenixCoreEnums.ViewModeEnum.Edit
                             Return True
-                        Case Tortenix.Xperios.Core.ViewModeEnum.Browse
+                        Case TortenixCoreEnums.ViewModeEnum.Browse
                             Return True
                         Case Else
                             Return True
@@ -559,7 +559,7 @@ Partial Public Class HireViewModel
     <VSEditor("tblDLInvoiceLine", "Bursary1")>
     Public ReadOnly Property Term1InvoiceLineID_Bursary1 As Guid?
         Get
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             End If
 
@@ -586,16 +586,16 @@ Partial Public Class HireViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.Core.ViewModeEnum.Add
+                        Case TortenixCoreEnums.ViewModeEnum.Add
                             ' Each bursary is tested on its own. In Add mode, Bursary 2 can be
                             ' visible while Bursary 1 is hidden.
                             If Me.Term1InvoiceLineID_Bursary1 Is Nothing Then
                                 Return False
                             End If
                             Return True
-                        Case Tortenix.Xperios.Core.ViewModeEnum.Edit
+                        Case TortenixCoreEnums.ViewModeEnum.Edit
                             Return True
-                        Case Tortenix.Xperios.Core.ViewModeEnum.Browse
+                        Case TortenixCoreEnums.ViewModeEnum.Browse
                             Return True
                         Case Else
                             Return True
@@ -614,7 +614,7 @@ Partial Public Class HireViewModel
     <VSEditor("tblDLInvoiceLine", "Bursary2")>
     Public ReadOnly Property Term1InvoiceLineID_Bursary2 As Guid?
         Get
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             End If
 
@@ -641,16 +641,16 @@ Partial Public Class HireViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.Core.ViewModeEnum.Add
+                        Case TortenixCoreEnums.ViewModeEnum.Add
                             ' Hidden in Add mode only when Nothing. The state of Bursary 1 has no
                             ' effect here.
                             If Me.Term1InvoiceLineID_Bursary2 Is Nothing Then
                                 Return False
                             End If
                             Return True
-                        Case Tortenix.Xperios.Core.ViewModeEnum.Edit
+                        Case TortenixCoreEnums.ViewModeEnum.Edit
                             Return True
-                        Case Tortenix.Xperios.Core.ViewModeEnum.Browse
+                        Case TortenixCoreEnums.ViewModeEnum.Browse
                             Return True
                         Case Else
                             Return True
@@ -669,7 +669,7 @@ Partial Public Class HireViewModel
     <VSEditor("tblDLInvoiceLine", "Bursary1Amt")>
     Public ReadOnly Property Term1InvoiceLineID_Bursary1Amt As Decimal
         Get
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return 1
             End If
 
@@ -708,16 +708,16 @@ Partial Public Class HireViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.Core.ViewModeEnum.Add
+                        Case TortenixCoreEnums.ViewModeEnum.Add
                             ' An amount of 0 hides the field in Add mode, regardless of whether a
                             ' Bursary 1 reference is set.
                             If Me.Term1InvoiceLineID_Bursary1Amt = 0 Then
                                 Return False
                             End If
                             Return True
-                        Case Tortenix.Xperios.Core.ViewModeEnum.Edit
+                        Case TortenixCoreEnums.ViewModeEnum.Edit
                             Return True
-                        Case Tortenix.Xperios.Core.ViewModeEnum.Browse
+                        Case TortenixCoreEnums.ViewModeEnum.Browse
                             Return True
                         Case Else
                             Return True
@@ -736,7 +736,7 @@ Partial Public Class HireViewModel
     <VSEditor("tblDLInvoiceLine", "Bursary2Amt")>
     Public ReadOnly Property Term1InvoiceLineID_Bursary2Amt As Decimal
         Get
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return 1
             End If
 
@@ -773,16 +773,16 @@ Partial Public Class HireViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.Core.ViewModeEnum.Add
+                        Case TortenixCoreEnums.ViewModeEnum.Add
                             ' Same zero rule as Bursary 1 Amt. For example, amounts of 50 and 0
                             ' show only the first amount in Add mode.
                             If Me.Term1InvoiceLineID_Bursary2Amt = 0 Then
                                 Return False
                             End If
                             Return True
-                        Case Tortenix.Xperios.Core.ViewModeEnum.Edit
+                        Case TortenixCoreEnums.ViewModeEnum.Edit
                             Return True
-                        Case Tortenix.Xperios.Core.ViewModeEnum.Browse
+                        Case TortenixCoreEnums.ViewModeEnum.Browse
                             Return True
                         Case Else
                             Return True
@@ -801,7 +801,7 @@ Partial Public Class HireViewModel
     <VSEditor("tblDLInvoiceLine", "Remission")>
     Public ReadOnly Property Term1InvoiceLineID_Remission As Guid?
         Get
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             End If
 
@@ -828,15 +828,15 @@ Partial Public Class HireViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.Core.ViewModeEnum.Add
+                        Case TortenixCoreEnums.ViewModeEnum.Add
                             ' An unset remission reference hides the field in Add mode only.
                             If Me.Term1InvoiceLineID_Remission Is Nothing Then
                                 Return False
                             End If
                             Return True
-                        Case Tortenix.Xperios.Core.ViewModeEnum.Edit
+                        Case TortenixCoreEnums.ViewModeEnum.Edit
                             Return True
-                        Case Tortenix.Xperios.Core.ViewModeEnum.Browse
+                        Case TortenixCoreEnums.ViewModeEnum.Browse
                             Return True
                         Case Else
                             Return True
@@ -855,7 +855,7 @@ Partial Public Class HireViewModel
     <VSEditor("tblDLInvoiceLine", "RemissionAmt")>
     Public ReadOnly Property Term1InvoiceLineID_RemissionAmt As Decimal
         Get
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return 1
             End If
 
@@ -892,16 +892,16 @@ Partial Public Class HireViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.Core.ViewModeEnum.Add
+                        Case TortenixCoreEnums.ViewModeEnum.Add
                             ' In Add mode, a remission amount of 0 hides the field even when a
                             ' remission reference is present.
                             If Me.Term1InvoiceLineID_RemissionAmt = 0 Then
                                 Return False
                             End If
                             Return True
-                        Case Tortenix.Xperios.Core.ViewModeEnum.Edit
+                        Case TortenixCoreEnums.ViewModeEnum.Edit
                             Return True
-                        Case Tortenix.Xperios.Core.ViewModeEnum.Browse
+                        Case TortenixCoreEnums.ViewModeEnum.Browse
                             Return True
                         Case Else
                             Return True
@@ -920,7 +920,7 @@ Partial Public Class HireViewModel
     <VSEditor("tblDLInvoiceLine", "DiscountCodeID")>
     Public ReadOnly Property Term1InvoiceLineID_DiscountCodeID As Guid?
         Get
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             End If
 
@@ -947,16 +947,16 @@ Partial Public Class HireViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.Core.ViewModeEnum.Add
+                        Case TortenixCoreEnums.ViewModeEnum.Add
                             ' In Add mode, a discount code of Nothing hides this field. The amount
                             ' and description fields apply their own checks separately.
                             If Me.Term1InvoiceLineID_DiscountCodeID Is Nothing Then
                                 Return False
                             End If
                             Return True
-                        Case Tortenix.Xperios.Core.ViewModeEnum.Edit
+                        Case TortenixCoreEnums.ViewModeEnum.Edit
                             Return True
-                        Case Tortenix.Xperios.Core.ViewModeEnum.Browse
+                        Case TortenixCoreEnums.ViewModeEnum.Browse
                             Return True
                         Case Else
                             Return True
@@ -975,7 +975,7 @@ Partial Public Class HireViewModel
     <VSEditor("tblDLInvoiceLine", "DiscountCodeAmt")>
     Public ReadOnly Property Term1InvoiceLineID_DiscountCodeAmt As Decimal
         Get
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return 1
             End If
 
@@ -1014,16 +1014,16 @@ Partial Public Class HireViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.Core.ViewModeEnum.Add
+                        Case TortenixCoreEnums.ViewModeEnum.Add
                             ' A discount amount of 0 hides the field in Add mode. A discount code
                             ' can therefore be visible while its amount is hidden.
                             If Me.Term1InvoiceLineID_DiscountCodeAmt = 0 Then
                                 Return False
                             End If
                             Return True
-                        Case Tortenix.Xperios.Core.ViewModeEnum.Edit
+                        Case TortenixCoreEnums.ViewModeEnum.Edit
                             Return True
-                        Case Tortenix.Xperios.Core.ViewModeEnum.Browse
+                        Case TortenixCoreEnums.ViewModeEnum.Browse
                             Return True
                         Case Else
                             Return True
@@ -1042,7 +1042,7 @@ Partial Public Class HireViewModel
     <VSEditor("tblDLInvoiceLine", "DiscountDsc", MaxLength:=255)>
     Public ReadOnly Property Term1InvoiceLineID_DiscountDsc As String
         Get
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 ' The placeholder is non-empty, so at design time the Add-mode check in the
                 ' Visible property passes and the field stays visible.
                 Return "(DiscountDsc Value)"
@@ -1075,7 +1075,7 @@ Partial Public Class HireViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.Core.ViewModeEnum.Add
+                        Case TortenixCoreEnums.ViewModeEnum.Add
                             ' VB treats a Nothing string as equal to "", so in Add mode this hides
                             ' the description both when it is empty and when the LK is not loaded
                             ' and the getter returned Nothing.
@@ -1083,9 +1083,9 @@ Partial Public Class HireViewModel
                                 Return False
                             End If
                             Return True
-                        Case Tortenix.Xperios.Core.ViewModeEnum.Edit
+                        Case TortenixCoreEnums.ViewModeEnum.Edit
                             Return True
-                        Case Tortenix.Xperios.Core.ViewModeEnum.Browse
+                        Case TortenixCoreEnums.ViewModeEnum.Browse
                             Return True
                         Case Else
                             Return True

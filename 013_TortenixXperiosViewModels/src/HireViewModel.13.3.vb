@@ -22,7 +22,7 @@ Partial Public Class HireViewModel
 	<Core.VSEditor("tblBooker", "Archive")>
 	Public ReadOnly Property Booker_Archive As Boolean
 		Get
-			If Core.ViewModels.Bootstrapper.IsDesignMode Then Return False
+			If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return False
 			Return Booker_BookerLK?.Archive
 		End Get
 	End Property
@@ -87,7 +87,7 @@ Partial Public Class HireViewModel
 
 	Public ReadOnly Property Bursary1_DisplayName As String
 		Get
-			If Core.ViewModels.Bootstrapper.IsDesignMode Then Return "(DisplayName)"
+			If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return "(DisplayName)"
 			Return Bursary1_BursaryLK?.DisplayName
 		End Get
 	End Property
@@ -100,7 +100,7 @@ Partial Public Class HireViewModel
 	<Core.VSEditor("tblBursary", "Archive")>
 	Public ReadOnly Property Bursary1_Archive As Boolean
 		Get
-			If Core.ViewModels.Bootstrapper.IsDesignMode Then Return False
+			If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return False
 			Return Bursary1_BursaryLK?.Archive
 		End Get
 	End Property
@@ -159,7 +159,7 @@ Partial Public Class HireViewModel
 
 	Public ReadOnly Property Bursary2_DisplayName As String
 		Get
-			If Core.ViewModels.Bootstrapper.IsDesignMode Then Return "(DisplayName)"
+			If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return "(DisplayName)"
 			Return Bursary2_BursaryLK?.DisplayName
 		End Get
 	End Property
@@ -172,7 +172,7 @@ Partial Public Class HireViewModel
 	<Core.VSEditor("tblBursary", "Archive")>
 	Public ReadOnly Property Bursary2_Archive As Boolean
 		Get
-			If Core.ViewModels.Bootstrapper.IsDesignMode Then Return False
+			If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return False
 			Return Bursary2_BursaryLK?.Archive
 		End Get
 	End Property
@@ -219,7 +219,7 @@ Partial Public Class HireViewModel
 
 	Public ReadOnly Property Debtor_DisplayName As String
 		Get
-			If Core.ViewModels.Bootstrapper.IsDesignMode Then Return "(DisplayName)"
+			If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return "(DisplayName)"
 			' This reads through Debtor_DebtorLK, so it can start a background load and return
 			' Nothing until that load has stored the debtor.
 			Return Debtor_DebtorLK?.DisplayName
@@ -268,10 +268,10 @@ Partial Public Class HireViewModel
 	Public ReadOnly Property Debtor_DebtorStatus_Visible As Boolean
 		Get
 			Select Case UserCodeCheckVisibility("Debtor_DebtorStatus")
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.InvisibleAlways : Return False
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.VisibleAlways : Return True
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.HideInViewMode
-					If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.ViewOnlyMode Then
+				Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.InvisibleAlways : Return False
+				Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.VisibleAlways : Return True
+				Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.HideInViewMode
+					If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.ViewOnlyMode Then
 						If Debtor_DebtorStatus = "" Then
 							Return False
 						Else
@@ -290,11 +290,11 @@ Partial Public Class HireViewModel
 	Public ReadOnly Property Debtor_DebtorStatus_Closed_Visible As Boolean
 		Get
 			Select Case UserCodeCheckVisibility("Debtor_DebtorStatus_Closed")
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.InvisibleAlways : Return False
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.VisibleAlways : Return True
+				Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.InvisibleAlways : Return False
+				Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.VisibleAlways : Return True
 				' The option entries for each status have no value of their own, so HideInViewMode
 				' keeps them visible in every mode.
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.HideInViewMode : Return True
+				Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.HideInViewMode : Return True
 				Case Else : Return False
 			End Select
 		End Get
@@ -304,9 +304,9 @@ Partial Public Class HireViewModel
 	Public ReadOnly Property Debtor_DebtorStatus_Held_Visible As Boolean
 		Get
 			Select Case UserCodeCheckVisibility("Debtor_DebtorStatus_Held")
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.InvisibleAlways : Return False
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.VisibleAlways : Return True
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.HideInViewMode : Return True
+				Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.InvisibleAlways : Return False
+				Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.VisibleAlways : Return True
+				Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.HideInViewMode : Return True
 				Case Else : Return False
 			End Select
 		End Get
@@ -316,9 +316,9 @@ Partial Public Class HireViewModel
 	Public ReadOnly Property Debtor_DebtorStatus_Normal_Visible As Boolean
 		Get
 			Select Case UserCodeCheckVisibility("Debtor_DebtorStatus_Normal")
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.InvisibleAlways : Return False
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.VisibleAlways : Return True
-				Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.HideInViewMode : Return True
+				Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.InvisibleAlways : Return False
+				Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.VisibleAlways : Return True
+				Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.HideInViewMode : Return True
 				Case Else : Return False
 			End Select
 		End Get

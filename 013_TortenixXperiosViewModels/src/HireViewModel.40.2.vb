@@ -44,7 +44,7 @@ Partial Public Class HireViewModel
     Public ReadOnly Property ProgressedFrom_DepositAmt As Decimal
         Get
             ' In design mode a fixed value is returned and ProgressedFrom_HireLK is never read.
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then Return 1
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return 1
             ' The null-conditional keeps this from throwing NullReferenceException when
             ' ProgressedFrom_HireLK is Nothing.
             Return ProgressedFrom_HireLK?.DepositAmt

@@ -206,7 +206,7 @@ Partial Public Class HireViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.ViewModes.Edit
+                        Case TortenixCoreEnums.ViewModes.Edit
                             ' In Edit mode a zero VAT amount is hidden unless the user override
                             ' says Show. For example, 0 hides the field and 2.50 shows it. Every
                             ' other view mode shows it. Setting DeliveryVATValue does not raise

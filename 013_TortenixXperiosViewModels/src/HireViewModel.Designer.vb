@@ -114,7 +114,7 @@ Partial Public Class HireViewModel
         Get
             Dim strVal As String = ""
             If Not UserGetLabelDsc("Term3InvoiceLineID_CalculationDsc", strVal) Then
-                strVal = Tortenix.Xperios.Utilities.XperiosLanguage.GetLanguageString("CalculationDsc", "Calculation")
+                strVal = XperiosLanguage.GetLanguageString("CalculationDsc", "Calculation")
             End If
             Return strVal
         End Get

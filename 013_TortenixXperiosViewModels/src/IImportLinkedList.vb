@@ -1,14 +1,14 @@
 Imports Tortenix.Xperios.Models
 
 Public Class ImportResourceCategory
-    Inherits IImportLinkedList
+    Implements IImportLinkedList
 
     Public Property ResourceCategory As Guid
     Public Property ResourceCategoryDsc As String
 
 End Class
 Public Class ImportResourceGroup
-    Inherits IImportLinkedList
+    Implements IImportLinkedList
 
     Public Property ResourceGroup As Guid
     Public Property ResourceGroupDsc As String
@@ -19,7 +19,7 @@ Public Class ImportResourceGroup
 
 End Class
 Public Class ImportResourceType
-    Inherits IImportLinkedList
+    Implements IImportLinkedList
 
     Public Property ResourceType As Guid
     Public Property ResourceTypeDsc As String
@@ -27,34 +27,34 @@ Public Class ImportResourceType
 
 End Class
 Public Class ImportActivityRate
-    Inherits IImportLinkedList
+    Implements IImportLinkedList
 
     Public Property ActivityRate As Guid
     Public Property ActivityRateDsc As String
 
 End Class
 Public Class ImportRemission
-    Inherits IImportLinkedList
+    Implements IImportLinkedList
 
     Public Property Remission As Guid
     Public Property RemissionDsc As String
 
 End Class
 Public Class ImportActivity
-    Inherits IImportLinkedList
+    Implements IImportLinkedList
 
     Public Property Activity As Guid
     Public Property ActivityDsc As String
 
 End Class
 Public Class ImportCentre
-    Inherits IImportLinkedList
+    Implements IImportLinkedList
 
     Public Property CentreID As Guid
     Public Property CentreName As String
 End Class
 Public Class ImportActivityPlan
-    Inherits IImportLinkedList
+    Implements IImportLinkedList
 
     Public Property ActivityPlan As Guid
     Public Property ActivityPlanDsc As String
@@ -78,7 +78,7 @@ Public Class ImportActivityPlan
 
 End Class
 Public Class ImportPupil
-    Inherits IImportLinkedList
+    Implements IImportLinkedList
 
     Public Property PupilID As Guid
     Public Property PupilNo As Integer
@@ -104,7 +104,7 @@ Public Class ImportPupil
 
 End Class
 Public Class ImportParent
-    Inherits IImportLinkedList
+    Implements IImportLinkedList
 
     Public Property ParentID As Guid
     Public Property Relationship As String
@@ -150,7 +150,7 @@ Public Class ImportParent
 
 End Class
 Public Class ImportDebtor
-    Inherits IImportLinkedList
+    Implements IImportLinkedList
 
     Public Property Debtor As Guid
 
@@ -158,34 +158,34 @@ Public Class ImportDebtor
 
 End Class
 Public Class ImportBooker
-    Inherits IImportLinkedList
+    Implements IImportLinkedList
 
     Public Property Booker As Guid
 
 End Class
 Public Class ImportRelationshipType
-    Inherits IImportLinkedList
+    Implements IImportLinkedList
 
     Public Property RelationshipType As Guid
     Public Property RelationshipTypeDsc As String
 
 End Class
 Public Class ImportGroup
-    Inherits IImportLinkedList
+    Implements IImportLinkedList
 
     Public Property GroupID As Guid
     Public Property GroupDsc As String
 
 End Class
 Public Class ImportProspectus
-    Inherits IImportLinkedList
+    Implements IImportLinkedList
 
     Public Property ProspectusID As Guid
     Public Property ProspectusDsc As String
 
 End Class
 Public Class ImportSchoolType
-    Inherits IImportLinkedList
+    Implements IImportLinkedList
 
     Public Property SchoolTypeID As Guid
     Public Property SchoolTypeDsc As String

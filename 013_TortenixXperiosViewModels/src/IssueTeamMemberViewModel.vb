@@ -91,7 +91,7 @@ Partial Public Class IssueTeamMemberViewModel
             ' A user-defined label wins. Otherwise the language string keyed "IssueTeam" is
             ' used, with "Issue Team" as the default text.
             If UserGetLabelDsc("IssueTeam", LabelDescription) = False Then
-                LabelDescription = Global.XperiosLanguage.GetLanguageString("IssueTeam", "Issue Team")
+                LabelDescription = XperiosLanguage.GetLanguageString("IssueTeam", "Issue Team")
             End If
             Return LabelDescription
         End Get
@@ -128,7 +128,7 @@ Partial Public Class IssueTeamMemberViewModel
             ' In VB a Nothing tooltip also equals "". Both a missing and an empty user tooltip
             ' fall back to the language string.
             If TooTipDescription = "" Then
-                TooTipDescription = Global.XperiosLanguage.GetLanguageString("IssueTeam_ToolTip", "Enter Issue Team")
+                TooTipDescription = XperiosLanguage.GetLanguageString("IssueTeam_ToolTip", "Enter Issue Team")
             End If
             Return TooTipDescription
         End Get
@@ -184,7 +184,7 @@ Partial Public Class IssueTeamMemberViewModel
         Get
             Dim LabelDescription As String = ""
             If UserGetLabelDsc("IssueTeamMember", LabelDescription) = False Then
-                LabelDescription = Global.XperiosLanguage.GetLanguageString("IssueTeamMember", "Issue Team Member")
+                LabelDescription = XperiosLanguage.GetLanguageString("IssueTeamMember", "Issue Team Member")
             End If
             Return LabelDescription
         End Get
@@ -217,7 +217,7 @@ Partial Public Class IssueTeamMemberViewModel
         Get
             Dim TooTipDescription As String = UserDefinedToolTip("IssueTeamMember")
             If TooTipDescription = "" Then
-                TooTipDescription = Global.XperiosLanguage.GetLanguageString("IssueTeamMember_ToolTip", "Enter Issue Team Member")
+                TooTipDescription = XperiosLanguage.GetLanguageString("IssueTeamMember_ToolTip", "Enter Issue Team Member")
             End If
             Return TooTipDescription
         End Get
@@ -274,7 +274,7 @@ Partial Public Class IssueTeamMemberViewModel
         Get
             Dim LabelDescription As String = ""
             If UserGetLabelDsc("UserID", LabelDescription) = False Then
-                LabelDescription = Global.XperiosLanguage.GetLanguageString("UserID", "User ID")
+                LabelDescription = XperiosLanguage.GetLanguageString("UserID", "User ID")
             End If
             Return LabelDescription
         End Get
@@ -307,7 +307,7 @@ Partial Public Class IssueTeamMemberViewModel
         Get
             Dim TooTipDescription As String = UserDefinedToolTip("UserID")
             If TooTipDescription = "" Then
-                TooTipDescription = Global.XperiosLanguage.GetLanguageString("UserID_ToolTip", "Enter User ID")
+                TooTipDescription = XperiosLanguage.GetLanguageString("UserID_ToolTip", "Enter User ID")
             End If
             Return TooTipDescription
         End Get
@@ -452,7 +452,7 @@ Partial Public Class IssueTeamMemberViewModel
         Get
             Dim LabelDescription As String = ""
             If UserGetLabelDsc("UserID_EmailSignature", LabelDescription) = False Then
-                LabelDescription = Global.XperiosLanguage.GetLanguageString("EmailSignature", "Email Signature")
+                LabelDescription = XperiosLanguage.GetLanguageString("EmailSignature", "Email Signature")
             End If
             Return LabelDescription
         End Get
@@ -511,7 +511,7 @@ Partial Public Class IssueTeamMemberViewModel
         Get
             Dim LabelDescription As String = ""
             If UserGetLabelDsc("UserID_LicenceAllocated", LabelDescription) = False Then
-                LabelDescription = Global.XperiosLanguage.GetLanguageString("LicenceAllocated", "Licence Allocated")
+                LabelDescription = XperiosLanguage.GetLanguageString("LicenceAllocated", "Licence Allocated")
             End If
             Return LabelDescription
         End Get
@@ -561,7 +561,7 @@ Partial Public Class IssueTeamMemberViewModel
         Get
             Dim LabelDescription As String = ""
             If UserGetLabelDsc("UserID_Theme", LabelDescription) = False Then
-                LabelDescription = Global.XperiosLanguage.GetLanguageString("Theme", "Theme")
+                LabelDescription = XperiosLanguage.GetLanguageString("Theme", "Theme")
             End If
             Return LabelDescription
         End Get
@@ -615,7 +615,7 @@ Partial Public Class IssueTeamMemberViewModel
         Get
             Dim LabelDescription As String = ""
             If UserGetLabelDsc("UserID_WorkEmail", LabelDescription) = False Then
-                LabelDescription = Global.XperiosLanguage.GetLanguageString("WorkEmail", "Work Email")
+                LabelDescription = XperiosLanguage.GetLanguageString("WorkEmail", "Work Email")
             End If
             Return LabelDescription
         End Get
@@ -669,7 +669,7 @@ Partial Public Class IssueTeamMemberViewModel
         Get
             Dim LabelDescription As String = ""
             If UserGetLabelDsc("UserID_Email", LabelDescription) = False Then
-                LabelDescription = Global.XperiosLanguage.GetLanguageString("Email", "Email")
+                LabelDescription = XperiosLanguage.GetLanguageString("Email", "Email")
             End If
             Return LabelDescription
         End Get
@@ -723,7 +723,7 @@ Partial Public Class IssueTeamMemberViewModel
         Get
             Dim LabelDescription As String = ""
             If UserGetLabelDsc("UserID_Title", LabelDescription) = False Then
-                LabelDescription = Global.XperiosLanguage.GetLanguageString("Title", "Title")
+                LabelDescription = XperiosLanguage.GetLanguageString("Title", "Title")
             End If
             Return LabelDescription
         End Get
@@ -777,7 +777,7 @@ Partial Public Class IssueTeamMemberViewModel
         Get
             Dim LabelDescription As String = ""
             If UserGetLabelDsc("UserID_FirstName", LabelDescription) = False Then
-                LabelDescription = Global.XperiosLanguage.GetLanguageString("FirstName", "First Name")
+                LabelDescription = XperiosLanguage.GetLanguageString("FirstName", "First Name")
             End If
             Return LabelDescription
         End Get
@@ -831,7 +831,7 @@ Partial Public Class IssueTeamMemberViewModel
         Get
             Dim LabelDescription As String = ""
             If UserGetLabelDsc("UserID_LastName", LabelDescription) = False Then
-                LabelDescription = Global.XperiosLanguage.GetLanguageString("LastName", "Last Name")
+                LabelDescription = XperiosLanguage.GetLanguageString("LastName", "Last Name")
             End If
             Return LabelDescription
         End Get
@@ -885,7 +885,7 @@ Partial Public Class IssueTeamMemberViewModel
         Get
             Dim LabelDescription As String = ""
             If UserGetLabelDsc("UserID_Mobile1", LabelDescription) = False Then
-                LabelDescription = Global.XperiosLanguage.GetLanguageString("Mobile1", "Mobile 1")
+                LabelDescription = XperiosLanguage.GetLanguageString("Mobile1", "Mobile 1")
             End If
             Return LabelDescription
         End Get
@@ -941,7 +941,7 @@ Partial Public Class IssueTeamMemberViewModel
         Get
             Dim LabelDescription As String = ""
             If UserGetLabelDsc("UserID_ZendevioContactID", LabelDescription) = False Then
-                LabelDescription = Global.XperiosLanguage.GetLanguageString("ZendevioContactID", "Zendevio Contact ID")
+                LabelDescription = XperiosLanguage.GetLanguageString("ZendevioContactID", "Zendevio Contact ID")
             End If
             Return LabelDescription
         End Get
@@ -997,7 +997,7 @@ Partial Public Class IssueTeamMemberViewModel
         Get
             Dim LabelDescription As String = ""
             If UserGetLabelDsc("UserID_BlockAllCommunication", LabelDescription) = False Then
-                LabelDescription = Global.XperiosLanguage.GetLanguageString("BlockAllCommunication", "Block All Communication")
+                LabelDescription = XperiosLanguage.GetLanguageString("BlockAllCommunication", "Block All Communication")
             End If
             Return LabelDescription
         End Get
@@ -1042,7 +1042,7 @@ Partial Public Class IssueTeamMemberViewModel
         Get
             Dim LabelDescription As String = ""
             If UserGetLabelDsc("UserID_Archive", LabelDescription) = False Then
-                LabelDescription = Global.XperiosLanguage.GetLanguageString("Archive", "Archive")
+                LabelDescription = XperiosLanguage.GetLanguageString("Archive", "Archive")
             End If
             Return LabelDescription
         End Get

@@ -53,7 +53,7 @@ Partial Public Class IssueViewModel
          ' A label set by user code wins. Otherwise the language string under the key "Archive" is
          ' used, with "Archive" as the fallback text. All three Archive labels share this key.
          If Me.UserGetLabelDsc("IssueClassification_Archive", lstrDefault) = False Then
-            Return Core.XperiosLanguage.GetLanguageString("Archive", "Archive")
+            Return XperiosLanguage.GetLanguageString("Archive", "Archive")
          Else
             Return lstrDefault
          End If
@@ -107,7 +107,7 @@ Partial Public Class IssueViewModel
          ' The language key and the fallback text differ here. The key is "IssueSeverityDsc" and
          ' the text shown when no translation exists is "Issue Severity".
          If Me.UserGetLabelDsc("IssueSeverity_IssueSeverityDsc", lstrDefault) = False Then
-            Return Core.XperiosLanguage.GetLanguageString("IssueSeverityDsc", "Issue Severity")
+            Return XperiosLanguage.GetLanguageString("IssueSeverityDsc", "Issue Severity")
          Else
             Return lstrDefault
          End If
@@ -164,7 +164,7 @@ Partial Public Class IssueViewModel
 
          Dim lstrDefault As String = ""
          If Me.UserGetLabelDsc("IssueSeverity_IssueSeverityFullDsc", lstrDefault) = False Then
-            Return Core.XperiosLanguage.GetLanguageString("IssueSeverityFullDsc", "Issue Severity Full")
+            Return XperiosLanguage.GetLanguageString("IssueSeverityFullDsc", "Issue Severity Full")
          Else
             Return lstrDefault
          End If
@@ -221,7 +221,7 @@ Partial Public Class IssueViewModel
 
          Dim lstrDefault As String = ""
          If Me.UserGetLabelDsc("IssueSeverity_IssueSeverityImportance", lstrDefault) = False Then
-            Return Core.XperiosLanguage.GetLanguageString("IssueSeverityImportance", "Issue Severity Importance")
+            Return XperiosLanguage.GetLanguageString("IssueSeverityImportance", "Issue Severity Importance")
          Else
             Return lstrDefault
          End If
@@ -260,7 +260,7 @@ Partial Public Class IssueViewModel
 
          Dim lstrDefault As String = ""
          If Me.UserGetLabelDsc("IssueSeverity_Archive", lstrDefault) = False Then
-            Return Core.XperiosLanguage.GetLanguageString("Archive", "Archive")
+            Return XperiosLanguage.GetLanguageString("Archive", "Archive")
          Else
             Return lstrDefault
          End If
@@ -308,7 +308,7 @@ Partial Public Class IssueViewModel
 
          Dim lstrDefault As String = ""
          If Me.UserGetLabelDsc("IssueTeam_IssueTeamDsc", lstrDefault) = False Then
-            Return Core.XperiosLanguage.GetLanguageString("IssueTeamDsc", "Issue Team")
+            Return XperiosLanguage.GetLanguageString("IssueTeamDsc", "Issue Team")
          Else
             Return lstrDefault
          End If
@@ -364,7 +364,7 @@ Partial Public Class IssueViewModel
 
          Dim lstrDefault As String = ""
          If Me.UserGetLabelDsc("IssueTeam_TriageTeam", lstrDefault) = False Then
-            Return Core.XperiosLanguage.GetLanguageString("TriageTeam", "Triage Team")
+            Return XperiosLanguage.GetLanguageString("TriageTeam", "Triage Team")
          Else
             Return lstrDefault
          End If
@@ -412,7 +412,7 @@ Partial Public Class IssueViewModel
 
          Dim lstrDefault As String = ""
          If Me.UserGetLabelDsc("IssueTeam_CRMTeam", lstrDefault) = False Then
-            Return Core.XperiosLanguage.GetLanguageString("CRMTeam", "CRMTeam")
+            Return XperiosLanguage.GetLanguageString("CRMTeam", "CRMTeam")
          Else
             Return lstrDefault
          End If
@@ -449,7 +449,7 @@ Partial Public Class IssueViewModel
 
          Dim lstrDefault As String = ""
          If Me.UserGetLabelDsc("IssueTeam_Archive", lstrDefault) = False Then
-            Return Core.XperiosLanguage.GetLanguageString("Archive", "Archive")
+            Return XperiosLanguage.GetLanguageString("Archive", "Archive")
          Else
             Return lstrDefault
          End If

@@ -73,7 +73,7 @@ Public Class Issue_SelectSummaryByZendevioIDViewModelCollection
 
         ' Runs even when the reply failed, so the current record moves to the first item of
         ' whatever list is already shown.
-        Call Me.RefreshCollectionList(Tortenix.Core.DataEnums.SetCurrentRecordEnum.First)
+        Call Me.RefreshCollectionList(Tortenix.Xperios.Core.DataEnums.SetCurrentRecordEnum.First)
     End Function
 
 End Class

@@ -40,7 +40,7 @@ Public Class LKAcademicYearViewModel
 			' A user-defined label takes priority; otherwise the language table is used with
 			' the English text as fallback.
 			If Not UserGetLabelDsc("AcademicYear", result) Then
-				result = Xperios.XperiosLanguage.GetLanguageString("AcademicYear", "Academic Year")
+				result = XperiosLanguage.GetLanguageString("AcademicYear", "Academic Year")
 			End If
 
 			Return result
@@ -76,7 +76,7 @@ Public Class LKAcademicYearViewModel
 		Get
 			Dim result As String = ""
 			If Not UserGetLabelDsc("AcademicYearDsc", result) Then
-				result = Xperios.XperiosLanguage.GetLanguageString("AcademicYearDsc", "Academic Year")
+				result = XperiosLanguage.GetLanguageString("AcademicYearDsc", "Academic Year")
 			End If
 
 			Return result
@@ -114,7 +114,7 @@ Public Class LKAcademicYearViewModel
 		Get
 			Dim result As String = ""
 			If Not UserGetLabelDsc("AcademicYearNo", result) Then
-				result = Xperios.XperiosLanguage.GetLanguageString("AcademicYearNo", "Academic Year No")
+				result = XperiosLanguage.GetLanguageString("AcademicYearNo", "Academic Year No")
 			End If
 
 			Return result
@@ -161,7 +161,7 @@ Public Class LKAcademicYearViewModel
 		Get
 			Dim result As String = ""
 			If Not UserGetLabelDsc("DefaultFirstSession", result) Then
-				result = Xperios.XperiosLanguage.GetLanguageString("DefaultFirstSession", "Default First Session")
+				result = XperiosLanguage.GetLanguageString("DefaultFirstSession", "Default First Session")
 			End If
 
 			Return result
@@ -201,7 +201,7 @@ Public Class LKAcademicYearViewModel
 		Get
 			Dim result As String = ""
 			If Not UserGetLabelDsc("DefaultSessions", result) Then
-				result = Xperios.XperiosLanguage.GetLanguageString("DefaultSessions", "Default Sessions")
+				result = XperiosLanguage.GetLanguageString("DefaultSessions", "Default Sessions")
 			End If
 
 			Return result
@@ -235,7 +235,7 @@ Public Class LKAcademicYearViewModel
 		Get
 			Dim result As String = ""
 			If Not UserGetLabelDsc("OpenSchedule", result) Then
-				result = Xperios.XperiosLanguage.GetLanguageString("OpenSchedule", "Open Schedule")
+				result = XperiosLanguage.GetLanguageString("OpenSchedule", "Open Schedule")
 			End If
 
 			Return result
@@ -268,7 +268,7 @@ Public Class LKAcademicYearViewModel
 		Get
 			Dim result As String = ""
 			If Not UserGetLabelDsc("OpenProgression", result) Then
-				result = Xperios.XperiosLanguage.GetLanguageString("OpenProgression", "Open Progression")
+				result = XperiosLanguage.GetLanguageString("OpenProgression", "Open Progression")
 			End If
 
 			Return result
@@ -323,7 +323,7 @@ Public Class LKAcademicYearViewModel
 		Get
 			Dim result As String = ""
 			If Not UserGetLabelDsc("OpenOrganisationInvoicing", result) Then
-				result = Xperios.XperiosLanguage.GetLanguageString("OpenOrganisationInvoicing", "Open Organisation Invoicing")
+				result = XperiosLanguage.GetLanguageString("OpenOrganisationInvoicing", "Open Organisation Invoicing")
 			End If
 
 			Return result
@@ -373,7 +373,7 @@ Public Class LKAcademicYearViewModel
 		Get
 			Dim result As String = ""
 			If Not UserGetLabelDsc("OpenIndividualInvoicing", result) Then
-				result = Xperios.XperiosLanguage.GetLanguageString("OpenIndividualInvoicing", "Open Individual Invoicing")
+				result = XperiosLanguage.GetLanguageString("OpenIndividualInvoicing", "Open Individual Invoicing")
 			End If
 
 			Return result
@@ -422,7 +422,7 @@ Public Class LKAcademicYearViewModel
 		Get
 			Dim result As String = ""
 			If Not UserGetLabelDsc("OpenOrganisationApplicationInvoicing", result) Then
-				result = Xperios.XperiosLanguage.GetLanguageString("OpenOrganisationApplicationInvoicing", "Open Organisation Application Invoicing")
+				result = XperiosLanguage.GetLanguageString("OpenOrganisationApplicationInvoicing", "Open Organisation Application Invoicing")
 			End If
 
 			Return result
@@ -472,7 +472,7 @@ Public Class LKAcademicYearViewModel
 		Get
 			Dim result As String = ""
 			If Not UserGetLabelDsc("OpenIndividualApplicationInvoicing", result) Then
-				result = Xperios.XperiosLanguage.GetLanguageString("OpenIndividualApplicationInvoicing", "Open Individual Application Invoicing")
+				result = XperiosLanguage.GetLanguageString("OpenIndividualApplicationInvoicing", "Open Individual Application Invoicing")
 			End If
 
 			Return result
@@ -509,7 +509,7 @@ Public Class LKAcademicYearViewModel
 		Get
 			Dim result As String = ""
 			If Not UserGetLabelDsc("Archive", result) Then
-				result = Xperios.XperiosLanguage.GetLanguageString("Archive", "Archive")
+				result = XperiosLanguage.GetLanguageString("Archive", "Archive")
 			End If
 
 			Return result

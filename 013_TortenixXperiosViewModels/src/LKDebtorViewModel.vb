@@ -53,7 +53,7 @@ Partial Public Class LKDebtorViewModel
             If UserGetLabelDsc("Debtor", strRes) = True Then
                 Return strRes
             End If
-            Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("Debtor", "Debtor")
+            Return XperiosLanguage.GetLanguageString("Debtor", "Debtor")
         End Get
     End Property
     ''' <summary>
@@ -98,7 +98,7 @@ Partial Public Class LKDebtorViewModel
             If UserGetLabelDsc(NameOf(AccountNo), strRes) = True Then
                 Return strRes
             End If
-            Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString(NameOf(AccountNo), "Account No")
+            Return XperiosLanguage.GetLanguageString(NameOf(AccountNo), "Account No")
         End Get
     End Property
     Public ReadOnly Property AccountNo_Visible As Boolean
@@ -167,7 +167,7 @@ Partial Public Class LKDebtorViewModel
             If UserGetLabelDsc(NameOf(DebtorStatus), strRes) = True Then
                 Return strRes
             End If
-            Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString(NameOf(DebtorStatus), "Debtor Status")
+            Return XperiosLanguage.GetLanguageString(NameOf(DebtorStatus), "Debtor Status")
         End Get
     End Property
     Public ReadOnly Property DebtorStatus_Visible As Boolean
@@ -278,7 +278,7 @@ Partial Public Class LKDebtorViewModel
             If UserGetLabelDsc(NameOf(DebtAllowanceDate), strRes) = True Then
                 Return strRes
             End If
-            Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString(NameOf(DebtAllowanceDate), "Debt Allowance Date")
+            Return XperiosLanguage.GetLanguageString(NameOf(DebtAllowanceDate), "Debt Allowance Date")
         End Get
     End Property
     Public ReadOnly Property DebtAllowanceDate_Visible As Boolean
@@ -316,7 +316,7 @@ Partial Public Class LKDebtorViewModel
             If UserGetLabelDsc(NameOf(DebtAllowanceNotes), strRes) = True Then
                 Return strRes
             End If
-            Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString(NameOf(DebtAllowanceNotes), "Debt Allowance Notes")
+            Return XperiosLanguage.GetLanguageString(NameOf(DebtAllowanceNotes), "Debt Allowance Notes")
         End Get
     End Property
     Public ReadOnly Property DebtAllowanceNotes_Visible As Boolean
@@ -379,7 +379,7 @@ Partial Public Class LKDebtorViewModel
             If UserGetLabelDsc(NameOf(InstallmentOption), strRes) = True Then
                 Return strRes
             End If
-            Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString(NameOf(InstallmentOption), "Installment Option")
+            Return XperiosLanguage.GetLanguageString(NameOf(InstallmentOption), "Installment Option")
         End Get
     End Property
     Public ReadOnly Property InstallmentOption_Visible As Boolean
@@ -452,7 +452,7 @@ Partial Public Class LKDebtorViewModel
             If UserGetLabelDsc(NameOf(DDSortCode), strRes) = True Then
                 Return strRes
             End If
-            Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString(NameOf(DDSortCode), "DDSort Code")
+            Return XperiosLanguage.GetLanguageString(NameOf(DDSortCode), "DDSort Code")
         End Get
     End Property
     Public ReadOnly Property DDSortCode_Visible As Boolean
@@ -489,7 +489,7 @@ Partial Public Class LKDebtorViewModel
             If UserGetLabelDsc(NameOf(DDAccountNo), strRes) = True Then
                 Return strRes
             End If
-            Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString(NameOf(DDAccountNo), "DDAccount No")
+            Return XperiosLanguage.GetLanguageString(NameOf(DDAccountNo), "DDAccount No")
         End Get
     End Property
     Public ReadOnly Property DDAccountNo_Visible As Boolean
@@ -526,7 +526,7 @@ Partial Public Class LKDebtorViewModel
             If UserGetLabelDsc(NameOf(DDAccountName), strRes) = True Then
                 Return strRes
             End If
-            Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString(NameOf(DDAccountName), "DDAccount Name")
+            Return XperiosLanguage.GetLanguageString(NameOf(DDAccountName), "DDAccount Name")
         End Get
     End Property
     Public ReadOnly Property DDAccountName_Visible As Boolean
@@ -582,7 +582,7 @@ Partial Public Class LKDebtorViewModel
             If UserGetLabelDsc(NameOf(DDAmount), strRes) = True Then
                 Return strRes
             End If
-            Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString(NameOf(DDAmount), "DDAmount")
+            Return XperiosLanguage.GetLanguageString(NameOf(DDAmount), "DDAmount")
         End Get
     End Property
     Public ReadOnly Property DDAmount_Visible As Boolean
@@ -621,7 +621,7 @@ Partial Public Class LKDebtorViewModel
             If UserGetLabelDsc(NameOf(DDRef), strRes) = True Then
                 Return strRes
             End If
-            Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString(NameOf(DDRef), "DDRef")
+            Return XperiosLanguage.GetLanguageString(NameOf(DDRef), "DDRef")
         End Get
     End Property
     Public ReadOnly Property DDRef_Visible As Boolean
@@ -678,7 +678,7 @@ Partial Public Class LKDebtorViewModel
             If UserGetLabelDsc(NameOf(DDStartDate), strRes) = True Then
                 Return strRes
             End If
-            Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString(NameOf(DDStartDate), "DDStart Date")
+            Return XperiosLanguage.GetLanguageString(NameOf(DDStartDate), "DDStart Date")
         End Get
     End Property
     Public ReadOnly Property DDStartDate_Visible As Boolean
@@ -732,7 +732,7 @@ Partial Public Class LKDebtorViewModel
             If UserGetLabelDsc(NameOf(DDNextPaymentDate), strRes) = True Then
                 Return strRes
             End If
-            Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString(NameOf(DDNextPaymentDate), "DDNext Payment Date")
+            Return XperiosLanguage.GetLanguageString(NameOf(DDNextPaymentDate), "DDNext Payment Date")
         End Get
     End Property
     Public ReadOnly Property DDNextPaymentDate_Visible As Boolean
@@ -782,7 +782,7 @@ Partial Public Class LKDebtorViewModel
             If UserGetLabelDsc(NameOf(DDSubmittedAmount), strRes) = True Then
                 Return strRes
             End If
-            Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString(NameOf(DDSubmittedAmount), "DDSubmitted Amount")
+            Return XperiosLanguage.GetLanguageString(NameOf(DDSubmittedAmount), "DDSubmitted Amount")
         End Get
     End Property
     Public ReadOnly Property DDSubmittedAmount_Visible As Boolean
@@ -836,7 +836,7 @@ Partial Public Class LKDebtorViewModel
             If UserGetLabelDsc(NameOf(DDSubmittedDate), strRes) = True Then
                 Return strRes
             End If
-            Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString(NameOf(DDSubmittedDate), "DDSubmitted Date")
+            Return XperiosLanguage.GetLanguageString(NameOf(DDSubmittedDate), "DDSubmitted Date")
         End Get
     End Property
     Public ReadOnly Property DDSubmittedDate_Visible As Boolean
@@ -890,7 +890,7 @@ Partial Public Class LKDebtorViewModel
             If UserGetLabelDsc(NameOf(GiftAidAgreementDate), strRes) = True Then
                 Return strRes
             End If
-            Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString(NameOf(GiftAidAgreementDate), "Gift Aid Agreement Date")
+            Return XperiosLanguage.GetLanguageString(NameOf(GiftAidAgreementDate), "Gift Aid Agreement Date")
         End Get
     End Property
     Public ReadOnly Property GiftAidAgreementDate_Visible As Boolean
@@ -944,7 +944,7 @@ Partial Public Class LKDebtorViewModel
             If UserGetLabelDsc(NameOf(LastPaymentReminder), strRes) = True Then
                 Return strRes
             End If
-            Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString(NameOf(LastPaymentReminder), "Last Payment Reminder")
+            Return XperiosLanguage.GetLanguageString(NameOf(LastPaymentReminder), "Last Payment Reminder")
         End Get
     End Property
     Public ReadOnly Property LastPaymentReminder_Visible As Boolean
@@ -994,7 +994,7 @@ Partial Public Class LKDebtorViewModel
             If UserGetLabelDsc(NameOf(OutstandingBalance), strRes) = True Then
                 Return strRes
             End If
-            Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString(NameOf(OutstandingBalance), "Outstanding Balance")
+            Return XperiosLanguage.GetLanguageString(NameOf(OutstandingBalance), "Outstanding Balance")
         End Get
     End Property
     Public ReadOnly Property OutstandingBalance_Visible As Boolean
@@ -1042,7 +1042,7 @@ Partial Public Class LKDebtorViewModel
             If UserGetLabelDsc(NameOf(ScheduledPayments), strRes) = True Then
                 Return strRes
             End If
-            Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString(NameOf(ScheduledPayments), "Scheduled Payments")
+            Return XperiosLanguage.GetLanguageString(NameOf(ScheduledPayments), "Scheduled Payments")
         End Get
     End Property
     Public ReadOnly Property ScheduledPayments_Visible As Boolean
@@ -1096,7 +1096,7 @@ Partial Public Class LKDebtorViewModel
             If UserGetLabelDsc(NameOf(LastInvoiceDate), strRes) = True Then
                 Return strRes
             End If
-            Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString(NameOf(LastInvoiceDate), "Last Invoice Date")
+            Return XperiosLanguage.GetLanguageString(NameOf(LastInvoiceDate), "Last Invoice Date")
         End Get
     End Property
     Public ReadOnly Property LastInvoiceDate_Visible As Boolean
@@ -1150,7 +1150,7 @@ Partial Public Class LKDebtorViewModel
             If UserGetLabelDsc(NameOf(LastPaymentDate), strRes) = True Then
                 Return strRes
             End If
-            Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString(NameOf(LastPaymentDate), "Last Payment Date")
+            Return XperiosLanguage.GetLanguageString(NameOf(LastPaymentDate), "Last Payment Date")
         End Get
     End Property
     Public ReadOnly Property LastPaymentDate_Visible As Boolean
@@ -1219,7 +1219,7 @@ Partial Public Class LKDebtorViewModel
             If UserGetLabelDsc(NameOf(LastCardPaymentStatus), strRes) = True Then
                 Return strRes
             End If
-            Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString(NameOf(LastCardPaymentStatus), "Last Card Payment Status")
+            Return XperiosLanguage.GetLanguageString(NameOf(LastCardPaymentStatus), "Last Card Payment Status")
         End Get
     End Property
     Public ReadOnly Property LastCardPaymentStatus_Visible As Boolean
@@ -1332,7 +1332,7 @@ Partial Public Class LKDebtorViewModel
             If UserGetLabelDsc(NameOf(ContactName), strRes) = True Then
                 Return strRes
             End If
-            Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString(NameOf(ContactName), "Contact Name")
+            Return XperiosLanguage.GetLanguageString(NameOf(ContactName), "Contact Name")
         End Get
     End Property
     Public ReadOnly Property ContactName_Visible As Boolean
@@ -1373,7 +1373,7 @@ Partial Public Class LKDebtorViewModel
             If UserGetLabelDsc(NameOf(Individual), strRes) = True Then
                 Return strRes
             End If
-            Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString(NameOf(Individual), "Individual")
+            Return XperiosLanguage.GetLanguageString(NameOf(Individual), "Individual")
         End Get
     End Property
     ''' <summary>
@@ -1413,7 +1413,7 @@ Partial Public Class LKDebtorViewModel
             If UserGetLabelDsc(NameOf(ContactCategory), strRes) = True Then
                 Return strRes
             End If
-            Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString(NameOf(ContactCategory), "Contact Category")
+            Return XperiosLanguage.GetLanguageString(NameOf(ContactCategory), "Contact Category")
         End Get
     End Property
     Public ReadOnly Property ContactCategory_Visible As Boolean
@@ -1452,7 +1452,7 @@ Partial Public Class LKDebtorViewModel
             If UserGetLabelDsc(NameOf(Title), strRes) = True Then
                 Return strRes
             End If
-            Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString(NameOf(Title), "Title")
+            Return XperiosLanguage.GetLanguageString(NameOf(Title), "Title")
         End Get
     End Property
     Public ReadOnly Property Title_Visible As Boolean
@@ -1489,7 +1489,7 @@ Partial Public Class LKDebtorViewModel
             If UserGetLabelDsc(NameOf(FirstName), strRes) = True Then
                 Return strRes
             End If
-            Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString(NameOf(FirstName), "First Name")
+            Return XperiosLanguage.GetLanguageString(NameOf(FirstName), "First Name")
         End Get
     End Property
     Public ReadOnly Property FirstName_Visible As Boolean
@@ -1526,7 +1526,7 @@ Partial Public Class LKDebtorViewModel
             If UserGetLabelDsc(NameOf(LastName), strRes) = True Then
                 Return strRes
             End If
-            Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString(NameOf(LastName), "Last Name")
+            Return XperiosLanguage.GetLanguageString(NameOf(LastName), "Last Name")
         End Get
     End Property
     Public ReadOnly Property LastName_Visible As Boolean
@@ -1563,7 +1563,7 @@ Partial Public Class LKDebtorViewModel
             If UserGetLabelDsc(NameOf(AddressLine1), strRes) = True Then
                 Return strRes
             End If
-            Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString(NameOf(AddressLine1), "Address Line 1")
+            Return XperiosLanguage.GetLanguageString(NameOf(AddressLine1), "Address Line 1")
         End Get
     End Property
     Public ReadOnly Property AddressLine1_Visible As Boolean
@@ -1600,7 +1600,7 @@ Partial Public Class LKDebtorViewModel
             If UserGetLabelDsc(NameOf(AddressLine2), strRes) = True Then
                 Return strRes
             End If
-            Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString(NameOf(AddressLine2), "Address Line 2")
+            Return XperiosLanguage.GetLanguageString(NameOf(AddressLine2), "Address Line 2")
         End Get
     End Property
     Public ReadOnly Property AddressLine2_Visible As Boolean
@@ -1637,7 +1637,7 @@ Partial Public Class LKDebtorViewModel
             If UserGetLabelDsc(NameOf(Town), strRes) = True Then
                 Return strRes
             End If
-            Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString(NameOf(Town), "Town")
+            Return XperiosLanguage.GetLanguageString(NameOf(Town), "Town")
         End Get
     End Property
     Public ReadOnly Property Town_Visible As Boolean
@@ -1674,7 +1674,7 @@ Partial Public Class LKDebtorViewModel
             If UserGetLabelDsc(NameOf(County), strRes) = True Then
                 Return strRes
             End If
-            Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString(NameOf(County), "County")
+            Return XperiosLanguage.GetLanguageString(NameOf(County), "County")
         End Get
     End Property
     Public ReadOnly Property County_Visible As Boolean
@@ -1711,7 +1711,7 @@ Partial Public Class LKDebtorViewModel
             If UserGetLabelDsc(NameOf(PostCode), strRes) = True Then
                 Return strRes
             End If
-            Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString(NameOf(PostCode), "Post Code")
+            Return XperiosLanguage.GetLanguageString(NameOf(PostCode), "Post Code")
         End Get
     End Property
     Public ReadOnly Property PostCode_Visible As Boolean
@@ -1748,7 +1748,7 @@ Partial Public Class LKDebtorViewModel
             If UserGetLabelDsc(NameOf(Email), strRes) = True Then
                 Return strRes
             End If
-            Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString(NameOf(Email), "Email")
+            Return XperiosLanguage.GetLanguageString(NameOf(Email), "Email")
         End Get
     End Property
     Public ReadOnly Property Email_Visible As Boolean
@@ -1785,7 +1785,7 @@ Partial Public Class LKDebtorViewModel
             If UserGetLabelDsc(NameOf(FinanceEmail), strRes) = True Then
                 Return strRes
             End If
-            Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString(NameOf(FinanceEmail), "Finance Email")
+            Return XperiosLanguage.GetLanguageString(NameOf(FinanceEmail), "Finance Email")
         End Get
     End Property
     Public ReadOnly Property FinanceEmail_Visible As Boolean
@@ -1822,7 +1822,7 @@ Partial Public Class LKDebtorViewModel
             If UserGetLabelDsc(NameOf(Mobile1), strRes) = True Then
                 Return strRes
             End If
-            Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString(NameOf(Mobile1), "Mobile 1")
+            Return XperiosLanguage.GetLanguageString(NameOf(Mobile1), "Mobile 1")
         End Get
     End Property
     Public ReadOnly Property Mobile1_Visible As Boolean
@@ -1859,7 +1859,7 @@ Partial Public Class LKDebtorViewModel
             If UserGetLabelDsc(NameOf(LandLine1), strRes) = True Then
                 Return strRes
             End If
-            Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString(NameOf(LandLine1), "Land Line 1")
+            Return XperiosLanguage.GetLanguageString(NameOf(LandLine1), "Land Line 1")
         End Get
     End Property
     Public ReadOnly Property LandLine1_Visible As Boolean
@@ -1905,7 +1905,7 @@ Partial Public Class LKDebtorViewModel
             If UserGetLabelDsc(NameOf(ZendevioContactID), strRes) = True Then
                 Return strRes
             End If
-            Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString(NameOf(ZendevioContactID), "Zendevio Contact ID")
+            Return XperiosLanguage.GetLanguageString(NameOf(ZendevioContactID), "Zendevio Contact ID")
         End Get
     End Property
     Public ReadOnly Property ZendevioContactID_Visible As Boolean
@@ -1945,7 +1945,7 @@ Partial Public Class LKDebtorViewModel
             If UserGetLabelDsc(NameOf(BlockAllCommunication), strRes) = True Then
                 Return strRes
             End If
-            Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString(NameOf(BlockAllCommunication), "Block All Communication")
+            Return XperiosLanguage.GetLanguageString(NameOf(BlockAllCommunication), "Block All Communication")
         End Get
     End Property
     Public ReadOnly Property BlockAllCommunication_Visible As Boolean
@@ -1982,7 +1982,7 @@ Partial Public Class LKDebtorViewModel
             If UserGetLabelDsc(NameOf(Archive), strRes) = True Then
                 Return strRes
             End If
-            Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString(NameOf(Archive), "Archive")
+            Return XperiosLanguage.GetLanguageString(NameOf(Archive), "Archive")
         End Get
     End Property
     ''' <summary>
@@ -2168,7 +2168,7 @@ Partial Public Class LKDebtorViewModel
     ''' </summary>
     Public ReadOnly Property FullName_Label As String
         Get
-            Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("Name_Label", "Name")
+            Return XperiosLanguage.GetLanguageString("Name_Label", "Name")
         End Get
     End Property
 

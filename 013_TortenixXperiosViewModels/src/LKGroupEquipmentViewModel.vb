@@ -28,7 +28,7 @@ Public Class LKGroupEquipmentViewModel
         Get
             ' In design mode, or before a model is loaded, this returns Guid.Empty so bindings and
             ' ID comparisons still work.
-            If Tortenix.Xperios.ViewModels.Bootstrapper.IsDesignMode OrElse LKGroupEquipmentModel Is Nothing Then
+            If Bootstrapper.IsDesignMode OrElse LKGroupEquipmentModel Is Nothing Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
                 Return LKGroupEquipmentModel.ID
@@ -69,7 +69,7 @@ Public Class LKGroupEquipmentViewModel
 
     Public ReadOnly Property GroupEquipmentDsc As String Implements ILKGroupEquipmentViewModel.GroupEquipmentDsc
         Get
-            If Tortenix.Xperios.ViewModels.Bootstrapper.IsDesignMode OrElse LKGroupEquipmentModel Is Nothing Then
+            If Bootstrapper.IsDesignMode OrElse LKGroupEquipmentModel Is Nothing Then
                 ' The placeholder is not empty, so GroupEquipmentDsc_Visible shows the field in
                 ' the designer.
                 Return "(GroupEquipmentDsc Value)"
@@ -113,7 +113,7 @@ Public Class LKGroupEquipmentViewModel
 
     Public ReadOnly Property GroupID As System.Guid Implements ILKGroupEquipmentViewModel.GroupID
         Get
-            If Tortenix.Xperios.ViewModels.Bootstrapper.IsDesignMode OrElse LKGroupEquipmentModel Is Nothing Then
+            If Bootstrapper.IsDesignMode OrElse LKGroupEquipmentModel Is Nothing Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
                 Return LKGroupEquipmentModel.GroupID
@@ -149,7 +149,7 @@ Public Class LKGroupEquipmentViewModel
 
     Public ReadOnly Property SizeRequired As Boolean Implements ILKGroupEquipmentViewModel.SizeRequired
         Get
-            If Tortenix.Xperios.ViewModels.Bootstrapper.IsDesignMode OrElse LKGroupEquipmentModel Is Nothing Then
+            If Bootstrapper.IsDesignMode OrElse LKGroupEquipmentModel Is Nothing Then
                 ' Design mode and a missing model both report False, so the size field reads as
                 ' not required.
                 Return False
@@ -187,7 +187,7 @@ Public Class LKGroupEquipmentViewModel
 
     Public ReadOnly Property SizeExample As String Implements ILKGroupEquipmentViewModel.SizeExample
         Get
-            If Tortenix.Xperios.ViewModels.Bootstrapper.IsDesignMode OrElse LKGroupEquipmentModel Is Nothing Then
+            If Bootstrapper.IsDesignMode OrElse LKGroupEquipmentModel Is Nothing Then
                 Return "(SizeExample Value)"
             Else
                 Return LKGroupEquipmentModel.SizeExample
@@ -229,7 +229,7 @@ Public Class LKGroupEquipmentViewModel
 
     Public ReadOnly Property Mandatory As Boolean Implements ILKGroupEquipmentViewModel.Mandatory
         Get
-            If Tortenix.Xperios.ViewModels.Bootstrapper.IsDesignMode OrElse LKGroupEquipmentModel Is Nothing Then
+            If Bootstrapper.IsDesignMode OrElse LKGroupEquipmentModel Is Nothing Then
                 Return False
             Else
                 Return LKGroupEquipmentModel.Mandatory
@@ -265,7 +265,7 @@ Public Class LKGroupEquipmentViewModel
 
     Public ReadOnly Property Cost As Decimal Implements ILKGroupEquipmentViewModel.Cost
         Get
-            If Tortenix.Xperios.ViewModels.Bootstrapper.IsDesignMode OrElse LKGroupEquipmentModel Is Nothing Then
+            If Bootstrapper.IsDesignMode OrElse LKGroupEquipmentModel Is Nothing Then
                 ' A nonzero design value keeps Cost_Visible True and gives Cost_Formatted
                 ' something to render.
                 Return 1

@@ -47,7 +47,7 @@ Public Class LKGroupViewModel
             ' that call returns False, and the English text is the fallback if the language table
             ' has no entry.
             If Not UserGetLabelDsc("GroupID", retValue) Then
-                retValue = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("GroupID", "Group ID")
+                retValue = XperiosLanguage.GetLanguageString("GroupID", "Group ID")
             End If
 
             Return retValue
@@ -91,7 +91,7 @@ Public Class LKGroupViewModel
             Dim retValue As String = ""
 
             If Not UserGetLabelDsc("GroupDsc", retValue) Then
-                retValue = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("GroupDsc", "Group")
+                retValue = XperiosLanguage.GetLanguageString("GroupDsc", "Group")
             End If
 
             Return retValue
@@ -136,7 +136,7 @@ Public Class LKGroupViewModel
             Dim retValue As String = ""
 
             If Not UserGetLabelDsc("ServiceType", retValue) Then
-                retValue = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ServiceType", "Service Type")
+                retValue = XperiosLanguage.GetLanguageString("ServiceType", "Service Type")
             End If
 
             Return retValue
@@ -174,7 +174,7 @@ Public Class LKGroupViewModel
             Dim retValue As String = ""
 
             If Not UserGetLabelDsc("CentreID", retValue) Then
-                retValue = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("CentreID", "Centre ID")
+                retValue = XperiosLanguage.GetLanguageString("CentreID", "Centre ID")
             End If
 
             Return retValue
@@ -222,7 +222,7 @@ Public Class LKGroupViewModel
             Dim retValue As String = ""
 
             If Not UserGetLabelDsc("Genre", retValue) Then
-                retValue = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("Genre", "Genre")
+                retValue = XperiosLanguage.GetLanguageString("Genre", "Genre")
             End If
 
             Return retValue
@@ -268,7 +268,7 @@ Public Class LKGroupViewModel
             Dim retValue As String = ""
 
             If Not UserGetLabelDsc("UsePart", retValue) Then
-                retValue = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("UsePart", "Use Part")
+                retValue = XperiosLanguage.GetLanguageString("UsePart", "Use Part")
             End If
 
             Return retValue
@@ -306,7 +306,7 @@ Public Class LKGroupViewModel
             Dim retValue As String = ""
 
             If Not UserGetLabelDsc("UseMemberNo", retValue) Then
-                retValue = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("UseMemberNo", "Use Member No")
+                retValue = XperiosLanguage.GetLanguageString("UseMemberNo", "Use Member No")
             End If
 
             Return retValue
@@ -353,7 +353,7 @@ Public Class LKGroupViewModel
             Dim retValue As String = ""
 
             If Not UserGetLabelDsc("ActivityRate", retValue) Then
-                retValue = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ActivityRate", "Activity Rate")
+                retValue = XperiosLanguage.GetLanguageString("ActivityRate", "Activity Rate")
             End If
 
             Return retValue
@@ -401,7 +401,7 @@ Public Class LKGroupViewModel
             Dim retValue As String = ""
 
             If Not UserGetLabelDsc("VATCode", retValue) Then
-                retValue = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("VATCode", "VATCode")
+                retValue = XperiosLanguage.GetLanguageString("VATCode", "VATCode")
             End If
 
             Return retValue
@@ -443,7 +443,7 @@ Public Class LKGroupViewModel
             Dim retValue As String = ""
 
             If Not UserGetLabelDsc("GAEnabled", retValue) Then
-                retValue = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("GAEnabled", "GAEnabled")
+                retValue = XperiosLanguage.GetLanguageString("GAEnabled", "GAEnabled")
             End If
 
             Return retValue
@@ -487,7 +487,7 @@ Public Class LKGroupViewModel
             Dim retValue As String = ""
 
             If Not UserGetLabelDsc("TeacherID", retValue) Then
-                retValue = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("TeacherID", "Teacher ID")
+                retValue = XperiosLanguage.GetLanguageString("TeacherID", "Teacher ID")
             End If
 
             Return retValue
@@ -535,7 +535,7 @@ Public Class LKGroupViewModel
             Dim retValue As String = ""
 
             If Not UserGetLabelDsc("Department", retValue) Then
-                retValue = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("Department", "Department")
+                retValue = XperiosLanguage.GetLanguageString("Department", "Department")
             End If
 
             Return retValue
@@ -583,7 +583,7 @@ Public Class LKGroupViewModel
             Dim retValue As String = ""
 
             If Not UserGetLabelDsc("LedgerCode", retValue) Then
-                retValue = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("LedgerCode", "Ledger Code")
+                retValue = XperiosLanguage.GetLanguageString("LedgerCode", "Ledger Code")
             End If
 
             Return retValue
@@ -631,7 +631,7 @@ Public Class LKGroupViewModel
             Dim retValue As String = ""
 
             If Not UserGetLabelDsc("ActivitySection", retValue) Then
-                retValue = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ActivitySection", "Activity Section")
+                retValue = XperiosLanguage.GetLanguageString("ActivitySection", "Activity Section")
             End If
 
             Return retValue
@@ -679,7 +679,7 @@ Public Class LKGroupViewModel
             Dim retValue As String = ""
 
             If Not UserGetLabelDsc("ActivityLevel", retValue) Then
-                retValue = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ActivityLevel", "Activity Level")
+                retValue = XperiosLanguage.GetLanguageString("ActivityLevel", "Activity Level")
             End If
 
             Return retValue
@@ -722,7 +722,7 @@ Public Class LKGroupViewModel
             Dim retValue As String = ""
 
             If Not UserGetLabelDsc("AgeFrom", retValue) Then
-                retValue = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("AgeFrom", "Age From")
+                retValue = XperiosLanguage.GetLanguageString("AgeFrom", "Age From")
             End If
 
             Return retValue
@@ -761,7 +761,7 @@ Public Class LKGroupViewModel
             Dim retValue As String = ""
 
             If Not UserGetLabelDsc("AgeTo", retValue) Then
-                retValue = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("AgeTo", "Age To")
+                retValue = XperiosLanguage.GetLanguageString("AgeTo", "Age To")
             End If
 
             Return retValue
@@ -799,7 +799,7 @@ Public Class LKGroupViewModel
             Dim retValue As String = ""
 
             If Not UserGetLabelDsc("FullDsc", retValue) Then
-                retValue = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("FullDsc", "Full")
+                retValue = XperiosLanguage.GetLanguageString("FullDsc", "Full")
             End If
 
             Return retValue
@@ -841,7 +841,7 @@ Public Class LKGroupViewModel
             Dim retValue As String = ""
 
             If Not UserGetLabelDsc("Audience", retValue) Then
-                retValue = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("Audience", "Audience")
+                retValue = XperiosLanguage.GetLanguageString("Audience", "Audience")
             End If
 
             Return retValue
@@ -883,7 +883,7 @@ Public Class LKGroupViewModel
             Dim retValue As String = ""
 
             If Not UserGetLabelDsc("MinimumRequirements", retValue) Then
-                retValue = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("MinimumRequirements", "Minimum Requirements")
+                retValue = XperiosLanguage.GetLanguageString("MinimumRequirements", "Minimum Requirements")
             End If
 
             Return retValue
@@ -925,7 +925,7 @@ Public Class LKGroupViewModel
             Dim retValue As String = ""
 
             If Not UserGetLabelDsc("Instructions", retValue) Then
-                retValue = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("Instructions", "Instructions")
+                retValue = XperiosLanguage.GetLanguageString("Instructions", "Instructions")
             End If
 
             Return retValue
@@ -973,7 +973,7 @@ Public Class LKGroupViewModel
             Dim retValue As String = ""
 
             If Not UserGetLabelDsc("ReportDiscipline", retValue) Then
-                retValue = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ReportDiscipline", "Report Discipline")
+                retValue = XperiosLanguage.GetLanguageString("ReportDiscipline", "Report Discipline")
             End If
 
             Return retValue
@@ -1015,7 +1015,7 @@ Public Class LKGroupViewModel
             Dim retValue As String = ""
 
             If Not UserGetLabelDsc("Tags", retValue) Then
-                retValue = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("Tags", "Tags")
+                retValue = XperiosLanguage.GetLanguageString("Tags", "Tags")
             End If
 
             Return retValue
@@ -1087,7 +1087,7 @@ Public Class LKGroupViewModel
             Dim retValue As String = ""
 
             If Not UserGetLabelDsc("EvidenceRequired", retValue) Then
-                retValue = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("EvidenceRequired", "Evidence Required")
+                retValue = XperiosLanguage.GetLanguageString("EvidenceRequired", "Evidence Required")
             End If
 
             Return retValue
@@ -1167,7 +1167,7 @@ Public Class LKGroupViewModel
             Dim retValue As String = ""
 
             If Not UserGetLabelDsc("EvidenceDsc", retValue) Then
-                retValue = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("EvidenceDsc", "Evidence")
+                retValue = XperiosLanguage.GetLanguageString("EvidenceDsc", "Evidence")
             End If
 
             Return retValue
@@ -1209,7 +1209,7 @@ Public Class LKGroupViewModel
             Dim retValue As String = ""
 
             If Not UserGetLabelDsc("RequestExperience", retValue) Then
-                retValue = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("RequestExperience", "Request Experience")
+                retValue = XperiosLanguage.GetLanguageString("RequestExperience", "Request Experience")
             End If
 
             Return retValue
@@ -1247,7 +1247,7 @@ Public Class LKGroupViewModel
             Dim retValue As String = ""
 
             If Not UserGetLabelDsc("RequestReason", retValue) Then
-                retValue = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("RequestReason", "Request Reason")
+                retValue = XperiosLanguage.GetLanguageString("RequestReason", "Request Reason")
             End If
 
             Return retValue
@@ -1288,7 +1288,7 @@ Public Class LKGroupViewModel
             Dim retValue As String = ""
 
             If Not UserGetLabelDsc("Archive", retValue) Then
-                retValue = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("Archive", "Archive")
+                retValue = XperiosLanguage.GetLanguageString("Archive", "Archive")
             End If
 
             Return retValue
@@ -1326,7 +1326,7 @@ Public Class LKGroupViewModel
             Dim retValue As String = ""
 
             If Not UserGetLabelDsc("RequestShareContactInfo", retValue) Then
-                retValue = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("RequestShareContactInfo", "Request Share Contact Info")
+                retValue = XperiosLanguage.GetLanguageString("RequestShareContactInfo", "Request Share Contact Info")
             End If
 
             Return retValue
@@ -1364,7 +1364,7 @@ Public Class LKGroupViewModel
             Dim retValue As String = ""
 
             If Not UserGetLabelDsc("UsePartLevel", retValue) Then
-                retValue = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("UsePartLevel", "Use Part Level")
+                retValue = XperiosLanguage.GetLanguageString("UsePartLevel", "Use Part Level")
             End If
 
             Return retValue
@@ -1408,7 +1408,7 @@ Public Class LKGroupViewModel
             Dim retValue As String = ""
 
             If Not UserGetLabelDsc("AdditionalInformationForm", retValue) Then
-                retValue = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("AdditionalInformationForm", "Additional Information Form")
+                retValue = XperiosLanguage.GetLanguageString("AdditionalInformationForm", "Additional Information Form")
             End If
 
             Return retValue
@@ -1452,7 +1452,7 @@ Public Class LKGroupViewModel
             Dim retValue As String = ""
 
             If Not UserGetLabelDsc("Capacity", retValue) Then
-                retValue = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("Capacity", "Capacity")
+                retValue = XperiosLanguage.GetLanguageString("Capacity", "Capacity")
             End If
 
             Return retValue
@@ -1520,7 +1520,7 @@ Public Class LKGroupViewModel
             Dim retValue As String = ""
 
             If Not UserGetLabelDsc("OverCapacityOption", retValue) Then
-                retValue = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("OverCapacityOption", "Over Capacity Option")
+                retValue = XperiosLanguage.GetLanguageString("OverCapacityOption", "Over Capacity Option")
             End If
 
             Return retValue
@@ -1610,7 +1610,7 @@ Public Class LKGroupViewModel
             If Not UserGetLabelDsc("ServiceTypeDsc", retValue) Then
                 ' The default text is the same as ServiceType_Label, but the key differs, so each
                 ' label can be changed separately.
-                retValue = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ServiceTypeDsc", "Service Type")
+                retValue = XperiosLanguage.GetLanguageString("ServiceTypeDsc", "Service Type")
             End If
 
             Return retValue
@@ -1652,7 +1652,7 @@ Public Class LKGroupViewModel
             Dim retValue As String = ""
 
             If Not UserGetLabelDsc("InvoiceFrequency", retValue) Then
-                retValue = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("InvoiceFrequency", "Invoice Frequency")
+                retValue = XperiosLanguage.GetLanguageString("InvoiceFrequency", "Invoice Frequency")
             End If
 
             Return retValue

@@ -49,7 +49,7 @@ Public Class LKNonWorkingTimeViewModel
             If UserGetLabelDsc("NonWorkingTime", dscValue) = True Then
                 Return dscValue
             Else
-                Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("NonWorkingTime", "Non Working Time")
+                Return XperiosLanguage.GetLanguageString("NonWorkingTime", "Non Working Time")
             End If
         End Get
     End Property
@@ -89,7 +89,7 @@ Public Class LKNonWorkingTimeViewModel
             If UserGetLabelDsc(NameOf(ContactID), dscValue) = True Then
                 Return dscValue
             Else
-                Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ContactID", "Contact ID")
+                Return XperiosLanguage.GetLanguageString("ContactID", "Contact ID")
             End If
         End Get
     End Property
@@ -130,7 +130,7 @@ Public Class LKNonWorkingTimeViewModel
             If UserGetLabelDsc(NameOf(ServiceType), dscValue) = True Then
                 Return dscValue
             Else
-                Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ServiceType", "Service Type")
+                Return XperiosLanguage.GetLanguageString("ServiceType", "Service Type")
             End If
         End Get
     End Property
@@ -167,7 +167,7 @@ Public Class LKNonWorkingTimeViewModel
             If UserGetLabelDsc(NameOf(AcademicYear), dscValue) = True Then
                 Return dscValue
             Else
-                Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("AcademicYear", "Academic Year")
+                Return XperiosLanguage.GetLanguageString("AcademicYear", "Academic Year")
             End If
         End Get
     End Property
@@ -216,7 +216,7 @@ Public Class LKNonWorkingTimeViewModel
             If UserGetLabelDsc(NameOf(FromDate), dscValue) = True Then
                 Return dscValue
             Else
-                Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString(NameOf(FromDate), "From Date")
+                Return XperiosLanguage.GetLanguageString(NameOf(FromDate), "From Date")
             End If
         End Get
     End Property
@@ -266,7 +266,7 @@ Public Class LKNonWorkingTimeViewModel
             If UserGetLabelDsc(NameOf(ToDate), dscValue) = True Then
                 Return dscValue
             Else
-                Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString(NameOf(ToDate), "To Date")
+                Return XperiosLanguage.GetLanguageString(NameOf(ToDate), "To Date")
             End If
         End Get
     End Property
@@ -306,7 +306,7 @@ Public Class LKNonWorkingTimeViewModel
             If UserGetLabelDsc(NameOf(LeaveType), dscValue) = True Then
                 Return dscValue
             Else
-                Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("LeaveType", "Leave Type")
+                Return XperiosLanguage.GetLanguageString("LeaveType", "Leave Type")
             End If
         End Get
     End Property
@@ -343,7 +343,7 @@ Public Class LKNonWorkingTimeViewModel
             If UserGetLabelDsc(NameOf(Description), dscValue) = True Then
                 Return dscValue
             Else
-                Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString(NameOf(Description), "Description")
+                Return XperiosLanguage.GetLanguageString(NameOf(Description), "Description")
             End If
         End Get
     End Property
@@ -381,7 +381,7 @@ Public Class LKNonWorkingTimeViewModel
             If UserGetLabelDsc(NameOf(Approved), dscValue) = True Then
                 Return dscValue
             Else
-                Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString(NameOf(Approved), "Approved")
+                Return XperiosLanguage.GetLanguageString(NameOf(Approved), "Approved")
             End If
         End Get
     End Property
@@ -419,7 +419,7 @@ Public Class LKNonWorkingTimeViewModel
             If UserGetLabelDsc(NameOf(Archive), dscValue) = True Then
                 Return dscValue
             Else
-                Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString(NameOf(Archive), "Archive")
+                Return XperiosLanguage.GetLanguageString(NameOf(Archive), "Archive")
             End If
         End Get
     End Property

@@ -62,7 +62,7 @@ Public Class LKRemissionEvidenceViewModel
             End If
             ' The key must match the property name, because user overrides and translations
             ' are looked up by the same string.
-            dbl = Client.XperiosLanguage.GetLanguageString("RemissionEvidence", "Remission Evidence")
+            dbl = XperiosLanguage.GetLanguageString("RemissionEvidence", "Remission Evidence")
             Return dbl
         End Get
     End Property
@@ -119,7 +119,7 @@ Public Class LKRemissionEvidenceViewModel
             If ulb Then
                 Return dbl
             End If
-            dbl = Client.XperiosLanguage.GetLanguageString("ActivityID", "Activity ID")
+            dbl = XperiosLanguage.GetLanguageString("ActivityID", "Activity ID")
             Return dbl
         End Get
     End Property
@@ -169,7 +169,7 @@ Public Class LKRemissionEvidenceViewModel
             End If
             ' This default text is the same as the RemissionEvidence label, so the two read
             ' alike unless a translation or override separates them.
-            dbl = Client.XperiosLanguage.GetLanguageString("RemissionEvidenceDsc", "Remission Evidence")
+            dbl = XperiosLanguage.GetLanguageString("RemissionEvidenceDsc", "Remission Evidence")
             Return dbl
         End Get
     End Property
@@ -225,7 +225,7 @@ Public Class LKRemissionEvidenceViewModel
             If ulb Then
                 Return dbl
             End If
-            dbl = Client.XperiosLanguage.GetLanguageString("MediaType", "Media Type")
+            dbl = XperiosLanguage.GetLanguageString("MediaType", "Media Type")
             Return dbl
         End Get
     End Property
@@ -278,7 +278,7 @@ Public Class LKRemissionEvidenceViewModel
             If ulb Then
                 Return dbl
             End If
-            dbl = Client.XperiosLanguage.GetLanguageString("FileExtension", "File Extension")
+            dbl = XperiosLanguage.GetLanguageString("FileExtension", "File Extension")
             Return dbl
         End Get
     End Property
@@ -331,7 +331,7 @@ Public Class LKRemissionEvidenceViewModel
             If ulb Then
                 Return dbl
             End If
-            dbl = Client.XperiosLanguage.GetLanguageString("LinkURL", "Link URL")
+            dbl = XperiosLanguage.GetLanguageString("LinkURL", "Link URL")
             Return dbl
         End Get
     End Property
@@ -402,7 +402,7 @@ Public Class LKRemissionEvidenceViewModel
             If ulb Then
                 Return dbl
             End If
-            dbl = Client.XperiosLanguage.GetLanguageString("DateEvidenceProvided", "Date Evidence Provided")
+            dbl = XperiosLanguage.GetLanguageString("DateEvidenceProvided", "Date Evidence Provided")
             Return dbl
         End Get
     End Property
@@ -457,7 +457,7 @@ Public Class LKRemissionEvidenceViewModel
             If ulb Then
                 Return dbl
             End If
-            dbl = Client.XperiosLanguage.GetLanguageString("ServiceTypeCategory", "Service Type Category")
+            dbl = XperiosLanguage.GetLanguageString("ServiceTypeCategory", "Service Type Category")
             Return dbl
         End Get
     End Property
@@ -514,7 +514,7 @@ Public Class LKRemissionEvidenceViewModel
             If ulb Then
                 Return dbl
             End If
-            dbl = Client.XperiosLanguage.GetLanguageString("TuitionApplicant", "Tuition Applicant")
+            dbl = XperiosLanguage.GetLanguageString("TuitionApplicant", "Tuition Applicant")
             Return dbl
         End Get
     End Property
@@ -571,7 +571,7 @@ Public Class LKRemissionEvidenceViewModel
             If ulb Then
                 Return dbl
             End If
-            dbl = Client.XperiosLanguage.GetLanguageString("GroupMemberID", "Group Member ID")
+            dbl = XperiosLanguage.GetLanguageString("GroupMemberID", "Group Member ID")
             Return dbl
         End Get
     End Property
@@ -627,7 +627,7 @@ Public Class LKRemissionEvidenceViewModel
             If ulb Then
                 Return dbl
             End If
-            dbl = Client.XperiosLanguage.GetLanguageString("HireID", "Hire ID")
+            dbl = XperiosLanguage.GetLanguageString("HireID", "Hire ID")
             Return dbl
         End Get
     End Property

@@ -177,7 +177,7 @@ Public Class LKVisionObservationCategoryViewModel
             ' A user-defined label wins. Otherwise the language string is used, falling back to
             ' the English text given.
             If Not UserGetLabelDsc("VisionObservationCategory", result) Then
-                result = Core.XperiosLanguage.GetLanguageString("VisionObservationCategory", "Vision Observation Category")
+                result = XperiosLanguage.GetLanguageString("VisionObservationCategory", "Vision Observation Category")
             End If
             Return result
         End Get
@@ -214,7 +214,7 @@ Public Class LKVisionObservationCategoryViewModel
         Get
             Dim result As String = ""
             If Not UserGetLabelDsc("VisionObservationCategoryDsc", result) Then
-                result = Core.XperiosLanguage.GetLanguageString("VisionObservationCategoryDsc", "Vision Observation Category")
+                result = XperiosLanguage.GetLanguageString("VisionObservationCategoryDsc", "Vision Observation Category")
             End If
             Return result
         End Get
@@ -250,7 +250,7 @@ Public Class LKVisionObservationCategoryViewModel
         Get
             Dim result As String = ""
             If Not UserGetLabelDsc("VisionObservationCategoryNo", result) Then
-                result = Core.XperiosLanguage.GetLanguageString("VisionObservationCategoryNo", "Vision Observation Category No")
+                result = XperiosLanguage.GetLanguageString("VisionObservationCategoryNo", "Vision Observation Category No")
             End If
             Return result
         End Get
@@ -283,7 +283,7 @@ Public Class LKVisionObservationCategoryViewModel
         Get
             Dim result As String = ""
             If Not UserGetLabelDsc("CategoryExplanation", result) Then
-                result = Core.XperiosLanguage.GetLanguageString("CategoryExplanation", "Category Explanation")
+                result = XperiosLanguage.GetLanguageString("CategoryExplanation", "Category Explanation")
             End If
             Return result
         End Get
@@ -318,7 +318,7 @@ Public Class LKVisionObservationCategoryViewModel
         Get
             Dim result As String = ""
             If Not UserGetLabelDsc("NoOfQuestions", result) Then
-                result = Core.XperiosLanguage.GetLanguageString("NoOfQuestions", "No Of Questions")
+                result = XperiosLanguage.GetLanguageString("NoOfQuestions", "No Of Questions")
             End If
             Return result
         End Get
@@ -351,7 +351,7 @@ Public Class LKVisionObservationCategoryViewModel
         Get
             Dim result As String = ""
             If Not UserGetLabelDsc("VisionObservationSection", result) Then
-                result = Core.XperiosLanguage.GetLanguageString("VisionObservationSection", "Vision Observation Section")
+                result = XperiosLanguage.GetLanguageString("VisionObservationSection", "Vision Observation Section")
             End If
             Return result
         End Get
@@ -385,7 +385,7 @@ Public Class LKVisionObservationCategoryViewModel
         Get
             Dim result As String = ""
             If Not UserGetLabelDsc("Archive", result) Then
-                result = Core.XperiosLanguage.GetLanguageString("Archive", "Archive")
+                result = XperiosLanguage.GetLanguageString("Archive", "Archive")
             End If
             Return result
         End Get

@@ -223,7 +223,7 @@ Public Class LanguageViewModel
           ' With no user rule, view mode hides the field when it is empty. Every other mode
           ' shows it.
           Select Case ViewMode()
-            Case Global.Tortenix.Xperios.Client.ViewModes.eView
+            Case TortenixCoreEnums.ViewModes.eView
               If LanguageCode = "" Then Return False
               Return True
             Case Else
@@ -295,7 +295,7 @@ Public Class LanguageViewModel
           ' With no user rule, view mode hides the field when it is empty. Every other mode
           ' shows it.
           Select Case ViewMode()
-            Case Global.Tortenix.Xperios.Client.ViewModes.eView
+            Case TortenixCoreEnums.ViewModes.eView
               If LanguageDsc = "" Then Return False
               Return True
             Case Else

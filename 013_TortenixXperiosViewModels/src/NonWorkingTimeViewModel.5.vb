@@ -22,7 +22,7 @@ Partial Public Class NonWorkingTimeViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Core.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             ' In VB, string equality treats Nothing as equal to "", so this hides
                             ' the field both when the account number is empty and when it is
                             ' Nothing.
@@ -82,7 +82,7 @@ Partial Public Class NonWorkingTimeViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Core.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             ' In view mode only the value 0 counts as empty. A customer number of
                             ' 0 is therefore hidden unless a user rule returns Show.
                             If Me.ContactID_CustomerNo = 0 Then
@@ -131,7 +131,7 @@ Partial Public Class NonWorkingTimeViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Core.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             ' Only a missing value hides this field. Any Guid, including the one
                             ' returned in design mode, counts as present and is shown.
                             If Me.ContactID_SchoolArea Is Nothing Then
@@ -178,7 +178,7 @@ Partial Public Class NonWorkingTimeViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Core.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             ' As with SchoolArea, only Nothing hides the field; every Guid value
                             ' is treated as present.
                             If Me.ContactID_CentreArea Is Nothing Then
@@ -225,7 +225,7 @@ Partial Public Class NonWorkingTimeViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Core.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             ' Only Nothing hides the field; every Guid value is treated as
                             ' present.
                             If Me.ContactID_TeacherArea Is Nothing Then
@@ -274,7 +274,7 @@ Partial Public Class NonWorkingTimeViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Core.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             ' A contact that is not loaded makes ContactID_SchoolName Nothing
                             ' through the ?. access. That compares equal to "" here, so the field
                             ' is hidden in that case too.
@@ -332,7 +332,7 @@ Partial Public Class NonWorkingTimeViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Core.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             ' Both "" and Nothing hide the description in view mode.
                             If Me.LeaveType_LeaveTypeDsc = "" Then
                                 Return False
@@ -378,7 +378,7 @@ Partial Public Class NonWorkingTimeViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Core.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             ' Both "" and Nothing hide the colour in view mode. The content itself
                             ' is not checked.
                             If Me.LeaveType_ColourHex = "" Then
@@ -425,7 +425,7 @@ Partial Public Class NonWorkingTimeViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Core.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             ' Both "" and Nothing hide the icon in view mode.
                             If Me.LeaveType_Icon = "" Then
                                 Return False
@@ -475,7 +475,7 @@ Partial Public Class NonWorkingTimeViewModel
                     ' A Boolean has no empty state, so with no user rule this field is shown in
                     ' every mode for both True and False. Both branches return True.
                     Select Case Me.ViewMode
-                        Case Core.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             Return True
                         Case Else
                             Return True
@@ -519,7 +519,7 @@ Partial Public Class NonWorkingTimeViewModel
                     ' As with TakeFromAllowance, a Boolean is never treated as empty, so the field
                     ' is shown in every mode unless a user rule hides it.
                     Select Case Me.ViewMode
-                        Case Core.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             Return True
                         Case Else
                             Return True
@@ -551,7 +551,7 @@ Partial Public Class NonWorkingTimeViewModel
                     ' Without a user rule Archive is shown in every mode. No value is checked
                     ' here.
                     Select Case Me.ViewMode
-                        Case Core.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             Return True
                         Case Else
                             Return True
@@ -602,7 +602,7 @@ Partial Public Class NonWorkingTimeViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Core.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             ' Both "" and Nothing from a missing service type hide the field in
                             ' view mode.
                             If Me.ServiceType_ServiceTypeDsc = "" Then
@@ -649,7 +649,7 @@ Partial Public Class NonWorkingTimeViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Core.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             ' Both "" and Nothing hide the title in view mode.
                             If Me.ServiceType_ServiceTypeTitle = "" Then
                                 Return False
@@ -695,7 +695,7 @@ Partial Public Class NonWorkingTimeViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Core.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             ' Both "" and Nothing hide the subtitle in view mode.
                             If Me.ServiceType_ServiceTypeSubTitle = "" Then
                                 Return False
@@ -767,7 +767,7 @@ Partial Public Class NonWorkingTimeViewModel
                     ' A Byte category is never treated as empty, so even 0 is shown in view mode
                     ' unless a user rule hides it.
                     Select Case Me.ViewMode
-                        Case Core.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             Return True
                         Case Else
                             Return True
@@ -808,7 +808,7 @@ Partial Public Class NonWorkingTimeViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Core.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             ' The view-mode check tests only for "" or Nothing. Text made only of
                             ' spaces still counts as present and is shown.
                             If Me.ServiceType_ServiceTypeFullDsc = "" Then
@@ -859,7 +859,7 @@ Partial Public Class NonWorkingTimeViewModel
                     ' LedgerCode is a non-nullable Guid, so no value is treated as empty. The
                     ' field is shown in every mode unless a user rule hides it.
                     Select Case Me.ViewMode
-                        Case Core.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             Return True
                         Case Else
                             Return True
@@ -902,7 +902,7 @@ Partial Public Class NonWorkingTimeViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Core.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             ' Only Nothing hides the department in view mode. Any Guid value is
                             ' shown.
                             If Me.ServiceType_Department Is Nothing Then

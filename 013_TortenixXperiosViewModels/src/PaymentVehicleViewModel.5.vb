@@ -127,8 +127,8 @@ Partial Public Class PaymentVehicleViewModel
                     Select Case ViewMode
                         ' These modes have an empty body and fall through to the final Return
                         ' True, so the field is shown whether or not a date is set.
-                        Case Core.ViewModeEnum.Create, Core.ViewModeEnum.Edit, Core.ViewModeEnum.Query, Core.ViewModeEnum.ReadOnly, Core.ViewModeEnum.Report
-                        Case Core.ViewModeEnum.Preview
+                        Case TortenixCoreEnums.ViewModeEnum.Create, TortenixCoreEnums.ViewModeEnum.Edit, TortenixCoreEnums.ViewModeEnum.Query, TortenixCoreEnums.ViewModeEnum.ReadOnly, TortenixCoreEnums.ViewModeEnum.Report
+                        Case TortenixCoreEnums.ViewModeEnum.Preview
                             ' In Preview the field is shown only when a date is set.
                             If (PaymentDate11.HasValue = False) Then Return False Else Return True
                         ' Unlisted view modes also fall through to Return True.
@@ -236,8 +236,8 @@ Partial Public Class PaymentVehicleViewModel
                 Case CheckVisibilityEnum.Show : Return True
                 Case CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.ViewModeEnum.Create, Core.ViewModeEnum.Edit, Core.ViewModeEnum.Query, Core.ViewModeEnum.ReadOnly, Core.ViewModeEnum.Report
-                        Case Core.ViewModeEnum.Preview
+                        Case TortenixCoreEnums.ViewModeEnum.Create, TortenixCoreEnums.ViewModeEnum.Edit, TortenixCoreEnums.ViewModeEnum.Query, TortenixCoreEnums.ViewModeEnum.ReadOnly, TortenixCoreEnums.ViewModeEnum.Report
+                        Case TortenixCoreEnums.ViewModeEnum.Preview
                             ' In Preview an empty PaymentDate12 is hidden. All other known modes
                             ' show it.
                             If (PaymentDate12.HasValue = False) Then Return False Else Return True
@@ -337,8 +337,8 @@ Partial Public Class PaymentVehicleViewModel
                 Case CheckVisibilityEnum.Show : Return True
                 Case CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.ViewModeEnum.Create, Core.ViewModeEnum.Edit, Core.ViewModeEnum.Query, Core.ViewModeEnum.ReadOnly, Core.ViewModeEnum.Report
-                        Case Core.ViewModeEnum.Preview
+                        Case TortenixCoreEnums.ViewModeEnum.Create, TortenixCoreEnums.ViewModeEnum.Edit, TortenixCoreEnums.ViewModeEnum.Query, TortenixCoreEnums.ViewModeEnum.ReadOnly, TortenixCoreEnums.ViewModeEnum.Report
+                        Case TortenixCoreEnums.ViewModeEnum.Preview
                             ' In Preview the field is shown only when PaymentDate2 holds a value.
                             If (PaymentDate2.HasValue = False) Then Return False Else Return True
                         Case Else
@@ -437,8 +437,8 @@ Partial Public Class PaymentVehicleViewModel
                 Case CheckVisibilityEnum.Show : Return True
                 Case CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.ViewModeEnum.Create, Core.ViewModeEnum.Edit, Core.ViewModeEnum.Query, Core.ViewModeEnum.ReadOnly, Core.ViewModeEnum.Report
-                        Case Core.ViewModeEnum.Preview
+                        Case TortenixCoreEnums.ViewModeEnum.Create, TortenixCoreEnums.ViewModeEnum.Edit, TortenixCoreEnums.ViewModeEnum.Query, TortenixCoreEnums.ViewModeEnum.ReadOnly, TortenixCoreEnums.ViewModeEnum.Report
+                        Case TortenixCoreEnums.ViewModeEnum.Preview
                             ' In Preview only a set PaymentDate3 is shown.
                             If (PaymentDate3.HasValue = False) Then Return False Else Return True
                         Case Else
@@ -536,8 +536,8 @@ Partial Public Class PaymentVehicleViewModel
                 Case CheckVisibilityEnum.Show : Return True
                 Case CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.ViewModeEnum.Create, Core.ViewModeEnum.Edit, Core.ViewModeEnum.Query, Core.ViewModeEnum.ReadOnly, Core.ViewModeEnum.Report
-                        Case Core.ViewModeEnum.Preview
+                        Case TortenixCoreEnums.ViewModeEnum.Create, TortenixCoreEnums.ViewModeEnum.Edit, TortenixCoreEnums.ViewModeEnum.Query, TortenixCoreEnums.ViewModeEnum.ReadOnly, TortenixCoreEnums.ViewModeEnum.Report
+                        Case TortenixCoreEnums.ViewModeEnum.Preview
                             ' In Preview the field is hidden while PaymentDate4 is empty.
                             If (PaymentDate4.HasValue = False) Then Return False Else Return True
                         Case Else
@@ -634,8 +634,8 @@ Partial Public Class PaymentVehicleViewModel
                 Case CheckVisibilityEnum.Show : Return True
                 Case CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.ViewModeEnum.Create, Core.ViewModeEnum.Edit, Core.ViewModeEnum.Query, Core.ViewModeEnum.ReadOnly, Core.ViewModeEnum.Report
-                        Case Core.ViewModeEnum.Preview
+                        Case TortenixCoreEnums.ViewModeEnum.Create, TortenixCoreEnums.ViewModeEnum.Edit, TortenixCoreEnums.ViewModeEnum.Query, TortenixCoreEnums.ViewModeEnum.ReadOnly, TortenixCoreEnums.ViewModeEnum.Report
+                        Case TortenixCoreEnums.ViewModeEnum.Preview
                             ' In Preview only a set PaymentDate5 is shown.
                             If (PaymentDate5.HasValue = False) Then Return False Else Return True
                         Case Else
@@ -733,8 +733,8 @@ Partial Public Class PaymentVehicleViewModel
                 Case CheckVisibilityEnum.Show : Return True
                 Case CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.ViewModeEnum.Create, Core.ViewModeEnum.Edit, Core.ViewModeEnum.Query, Core.ViewModeEnum.ReadOnly, Core.ViewModeEnum.Report
-                        Case Core.ViewModeEnum.Preview
+                        Case TortenixCoreEnums.ViewModeEnum.Create, TortenixCoreEnums.ViewModeEnum.Edit, TortenixCoreEnums.ViewModeEnum.Query, TortenixCoreEnums.ViewModeEnum.ReadOnly, TortenixCoreEnums.ViewModeEnum.Report
+                        Case TortenixCoreEnums.ViewModeEnum.Preview
                             ' In Preview the field is shown only when PaymentDate6 has a value.
                             If (PaymentDate6.HasValue = False) Then Return False Else Return True
                         Case Else

@@ -46,7 +46,7 @@ Partial Public Class PaymentVehicleViewModel
         Get
             ' In the designer the getter returns a fixed non-null value, so the field renders
             ' as set.
-            If Xperios.Core.Bootstrapper.IsDesignMode Then Return (Guid.Parse("00000000-0000-0000-0000-000000000000"))
+            If Bootstrapper.IsDesignMode Then Return (Guid.Parse("00000000-0000-0000-0000-000000000000"))
             ' Without an ItemModel the year reads as Nothing and every setter in this class
             ' does nothing. Bindings therefore see empty values instead of errors.
             If ItemModel Is Nothing Then Return (Nothing)
@@ -112,7 +112,7 @@ Partial Public Class PaymentVehicleViewModel
             ElseIf Me.AvailableAcademicYearLK.Count = 0 Then
                 ' With no academic years defined, the year stays unset and only a message is
                 ' shown.
-                Xperios.ViewModels.BaseViewModel.DisplayMessage("Select " & AcademicYear_Label, "No 'Academic Years' found. Please close this form and define at least one 'Academic Year' in order to select this option")
+                Tortenix.Core.ViewModels.BaseViewModel.DisplayMessage("Select " & AcademicYear_Label, "No 'Academic Years' found. Please close this form and define at least one 'Academic Year' in order to select this option")
             Else
                 ' Ticking always assigns the first available entry. Ticking a box that is
                 ' already ticked therefore replaces the current selection with that entry
@@ -139,7 +139,7 @@ Partial Public Class PaymentVehicleViewModel
             Select Case UserCodeCheckVisibility("AcademicYear")
                 Case CheckVisibilityEnum.Hide
                     Return (False)
-                Case Core.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return (True)
                 Case CheckVisibilityEnum.Notspecified
                     If Me.ViewMode = PresentationViewModeEnum.View Then
@@ -172,7 +172,7 @@ Partial Public Class PaymentVehicleViewModel
     <VSEditor("tblPaymentVehicle", "AuthorisationCode", MaxLength:=50)>
     Public Property AuthorisationCode As String
         Get
-            If Xperios.Core.Bootstrapper.IsDesignMode Then Return ("(AuthorisationCode Value)")
+            If Bootstrapper.IsDesignMode Then Return ("(AuthorisationCode Value)")
             Return (If(ItemModel Is Nothing, Nothing, ItemModel.AuthorisationCode))
         End Get
         Set(value As String)
@@ -206,7 +206,7 @@ Partial Public Class PaymentVehicleViewModel
             Select Case UserCodeCheckVisibility("AuthorisationCode")
                 Case CheckVisibilityEnum.Hide
                     Return (False)
-                Case Core.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return (True)
                 Case CheckVisibilityEnum.Notspecified
                     If Me.ViewMode = PresentationViewModeEnum.View Then
@@ -248,7 +248,7 @@ Partial Public Class PaymentVehicleViewModel
         Get
             ' In the designer the amounts read as 1, so the formatted and visible variants
             ' have a non-zero sample to show.
-            If Xperios.Core.Bootstrapper.IsDesignMode Then Return (1)
+            If Bootstrapper.IsDesignMode Then Return (1)
             Return (If(ItemModel Is Nothing, 0, ItemModel.Bursary1Amt))
         End Get
         Set(value As Decimal)
@@ -286,7 +286,7 @@ Partial Public Class PaymentVehicleViewModel
             Select Case UserCodeCheckVisibility("Bursary1Amt")
                 Case CheckVisibilityEnum.Hide
                     Return (False)
-                Case Core.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return (True)
                 Case CheckVisibilityEnum.Notspecified
                     If Me.ViewMode = PresentationViewModeEnum.View Then
@@ -324,7 +324,7 @@ Partial Public Class PaymentVehicleViewModel
     <VSEditor("tblPaymentVehicle", "Bursary2Amt")>
     Public Property Bursary2Amt As Decimal
         Get
-            If Xperios.Core.Bootstrapper.IsDesignMode Then Return (1)
+            If Bootstrapper.IsDesignMode Then Return (1)
             Return (If(ItemModel Is Nothing, 0, ItemModel.Bursary2Amt))
         End Get
         Set(value As Decimal)
@@ -360,7 +360,7 @@ Partial Public Class PaymentVehicleViewModel
             Select Case UserCodeCheckVisibility("Bursary2Amt")
                 Case CheckVisibilityEnum.Hide
                     Return (False)
-                Case Core.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return (True)
                 Case CheckVisibilityEnum.Notspecified
                     If Me.ViewMode = PresentationViewModeEnum.View Then
@@ -386,7 +386,7 @@ Partial Public Class PaymentVehicleViewModel
     <VSEditor("tblPaymentVehicle", "CalcDesc", MaxLength:=10000)>
     Public Property CalcDesc As String
         Get
-            If Xperios.Core.Bootstrapper.IsDesignMode Then Return ("(CalcDesc Value)")
+            If Bootstrapper.IsDesignMode Then Return ("(CalcDesc Value)")
             Return (If(ItemModel Is Nothing, Nothing, ItemModel.CalcDesc))
         End Get
         Set(value As String)
@@ -417,7 +417,7 @@ Partial Public Class PaymentVehicleViewModel
             Select Case UserCodeCheckVisibility("CalcDesc")
                 Case CheckVisibilityEnum.Hide
                     Return (False)
-                Case Core.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return (True)
                 Case CheckVisibilityEnum.Notspecified
                     If Me.ViewMode = PresentationViewModeEnum.View Then
@@ -443,7 +443,7 @@ Partial Public Class PaymentVehicleViewModel
     <VSEditor("tblPaymentVehicle", "CardFirstName", MaxLength:=30)>
     Public Property CardFirstName As String
         Get
-            If Xperios.Core.Bootstrapper.IsDesignMode Then Return ("(CardFirstName Value)")
+            If Bootstrapper.IsDesignMode Then Return ("(CardFirstName Value)")
             Return (If(ItemModel Is Nothing, Nothing, ItemModel.CardFirstName))
         End Get
         Set(value As String)
@@ -474,7 +474,7 @@ Partial Public Class PaymentVehicleViewModel
             Select Case UserCodeCheckVisibility("CardFirstName")
                 Case CheckVisibilityEnum.Hide
                     Return (False)
-                Case Core.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return (True)
                 Case CheckVisibilityEnum.Notspecified
                     If Me.ViewMode = PresentationViewModeEnum.View Then
@@ -500,7 +500,7 @@ Partial Public Class PaymentVehicleViewModel
     <VSEditor("tblPaymentVehicle", "CardLastName", MaxLength:=30)>
     Public Property CardLastName As String
         Get
-            If Xperios.Core.Bootstrapper.IsDesignMode Then Return ("(CardLastName Value)")
+            If Bootstrapper.IsDesignMode Then Return ("(CardLastName Value)")
             Return (If(ItemModel Is Nothing, Nothing, ItemModel.CardLastName))
         End Get
         Set(value As String)
@@ -531,7 +531,7 @@ Partial Public Class PaymentVehicleViewModel
             Select Case UserCodeCheckVisibility("CardLastName")
                 Case CheckVisibilityEnum.Hide
                     Return (False)
-                Case Core.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return (True)
                 Case CheckVisibilityEnum.Notspecified
                     If Me.ViewMode = PresentationViewModeEnum.View Then
@@ -557,7 +557,7 @@ Partial Public Class PaymentVehicleViewModel
     <VSEditor("tblPaymentVehicle", "CardType", MaxLength:=50)>
     Public Property CardType As String
         Get
-            If Xperios.Core.Bootstrapper.IsDesignMode Then Return ("(CardType Value)")
+            If Bootstrapper.IsDesignMode Then Return ("(CardType Value)")
             Return (If(ItemModel Is Nothing, Nothing, ItemModel.CardType))
         End Get
         Set(value As String)
@@ -588,7 +588,7 @@ Partial Public Class PaymentVehicleViewModel
             Select Case UserCodeCheckVisibility("CardType")
                 Case CheckVisibilityEnum.Hide
                     Return (False)
-                Case Core.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return (True)
                 Case CheckVisibilityEnum.Notspecified
                     If Me.ViewMode = PresentationViewModeEnum.View Then
@@ -623,7 +623,7 @@ Partial Public Class PaymentVehicleViewModel
     <VSEditor("tblPaymentVehicle", "DeliveryAmt")>
     Public Property DeliveryAmt As Decimal
         Get
-            If Xperios.Core.Bootstrapper.IsDesignMode Then Return (1)
+            If Bootstrapper.IsDesignMode Then Return (1)
             Return (If(ItemModel Is Nothing, 0, ItemModel.DeliveryAmt))
         End Get
         Set(value As Decimal)
@@ -659,7 +659,7 @@ Partial Public Class PaymentVehicleViewModel
             Select Case UserCodeCheckVisibility("DeliveryAmt")
                 Case CheckVisibilityEnum.Hide
                     Return (False)
-                Case Core.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return (True)
                 Case CheckVisibilityEnum.Notspecified
                     If Me.ViewMode = PresentationViewModeEnum.View Then
@@ -694,7 +694,7 @@ Partial Public Class PaymentVehicleViewModel
     <VSEditor("tblPaymentVehicle", "DepositAmt")>
     Public Property DepositAmt As Decimal
         Get
-            If Xperios.Core.Bootstrapper.IsDesignMode Then Return (1)
+            If Bootstrapper.IsDesignMode Then Return (1)
             Return (If(ItemModel Is Nothing, 0, ItemModel.DepositAmt))
         End Get
         Set(value As Decimal)
@@ -730,7 +730,7 @@ Partial Public Class PaymentVehicleViewModel
             Select Case UserCodeCheckVisibility("DepositAmt")
                 Case CheckVisibilityEnum.Hide
                     Return (False)
-                Case Core.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return (True)
                 Case CheckVisibilityEnum.Notspecified
                     If Me.ViewMode = PresentationViewModeEnum.View Then
@@ -765,7 +765,7 @@ Partial Public Class PaymentVehicleViewModel
     <VSEditor("tblPaymentVehicle", "DiscountCodeAmt")>
     Public Property DiscountCodeAmt As Decimal
         Get
-            If Xperios.Core.Bootstrapper.IsDesignMode Then Return (1)
+            If Bootstrapper.IsDesignMode Then Return (1)
             Return (If(ItemModel Is Nothing, 0, ItemModel.DiscountCodeAmt))
         End Get
         Set(value As Decimal)
@@ -801,7 +801,7 @@ Partial Public Class PaymentVehicleViewModel
             Select Case UserCodeCheckVisibility("DiscountCodeAmt")
                 Case CheckVisibilityEnum.Hide
                     Return (False)
-                Case Core.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return (True)
                 Case CheckVisibilityEnum.Notspecified
                     If Me.ViewMode = PresentationViewModeEnum.View Then

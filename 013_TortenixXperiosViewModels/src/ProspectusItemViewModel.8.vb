@@ -108,7 +108,7 @@ Partial Public Class ProspectusItemViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Core.ViewMode.View Then
+                    If ViewMode = TortenixCoreEnums.ViewMode.View Then
                         ' In VB the = operator treats Nothing and "" as equal. A rate that is not
                         ' linked and a blank code both hide the field in View mode. In any other
                         ' view mode the field stays visible even when it is blank.
@@ -247,7 +247,7 @@ Partial Public Class ProspectusItemViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Core.ViewMode.View Then
+                    If ViewMode = TortenixCoreEnums.ViewMode.View Then
                         ' A duration of 0 hides the field in View mode. A missing rate also reads
                         ' as 0 here, so the two cases cannot be told apart.
                         If ActivityRate1_Duration = 0 Then
@@ -287,7 +287,7 @@ Partial Public Class ProspectusItemViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' Both branches return True. A Boolean field is never hidden for being False,
                     ' so only an explicit Hide setting removes it.
-                    If ViewMode = Core.ViewMode.View Then
+                    If ViewMode = TortenixCoreEnums.ViewMode.View Then
                         Return True
                     Else
                         Return True
@@ -329,7 +329,7 @@ Partial Public Class ProspectusItemViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Core.ViewMode.View Then
+                    If ViewMode = TortenixCoreEnums.ViewMode.View Then
                         ' The Single is compared with 0 exactly. Only a value of exactly zero
                         ' hides the field in View mode, and that includes the 0 produced when no
                         ' rate is linked.
@@ -368,7 +368,7 @@ Partial Public Class ProspectusItemViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Core.ViewMode.View Then
+                    If ViewMode = TortenixCoreEnums.ViewMode.View Then
                         ' A pupil count of 0 hides the field in View mode, and so does a missing
                         ' rate, which reads as 0.
                         If ActivityRate1_ContactTimeBand1Pupils = 0 Then
@@ -413,7 +413,7 @@ Partial Public Class ProspectusItemViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Core.ViewMode.View Then
+                    If ViewMode = TortenixCoreEnums.ViewMode.View Then
                         If ActivityRate1_ContactTimeBand1Duration = 0 Then
                             Return False
                         Else
@@ -456,7 +456,7 @@ Partial Public Class ProspectusItemViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Core.ViewMode.View Then
+                    If ViewMode = TortenixCoreEnums.ViewMode.View Then
                         If ActivityRate1_ContactTimeBand2Duration = 0 Then
                             Return False
                         Else
@@ -492,7 +492,7 @@ Partial Public Class ProspectusItemViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Core.ViewMode.View Then
+                    If ViewMode = TortenixCoreEnums.ViewMode.View Then
                         Return True
                     Else
                         Return True
@@ -550,7 +550,7 @@ Partial Public Class ProspectusItemViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Core.ViewMode.View Then
+                    If ViewMode = TortenixCoreEnums.ViewMode.View Then
                         ' Nothing equals "" under VB's =, so a missing rate hides this field in
                         ' View mode just as a blank code does.
                         If ActivityRate1_FreePeriods = "" Then
@@ -644,7 +644,7 @@ Partial Public Class ProspectusItemViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Core.ViewMode.View Then
+                    If ViewMode = TortenixCoreEnums.ViewMode.View Then
                         Return True
                     Else
                         Return True
@@ -675,7 +675,7 @@ Partial Public Class ProspectusItemViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Core.ViewMode.View Then
+                    If ViewMode = TortenixCoreEnums.ViewMode.View Then
                         Return True
                     Else
                         Return True
@@ -706,7 +706,7 @@ Partial Public Class ProspectusItemViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Core.ViewMode.View Then
+                    If ViewMode = TortenixCoreEnums.ViewMode.View Then
                         Return True
                     Else
                         Return True

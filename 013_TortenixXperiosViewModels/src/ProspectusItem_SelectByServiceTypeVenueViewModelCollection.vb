@@ -78,7 +78,7 @@ Public Class ProspectusItem_SelectByServiceTypeVenueViewModelCollection
 
         ' This runs whether or not the load succeeded, so the current record is reset to the first
         ' item of whatever list remains.
-        Me.RefreshCollectionList(Tortenix.Core.DataEnums.SetCurrentRecordEnum.First)
+        Me.RefreshCollectionList(Tortenix.Xperios.Core.DataEnums.SetCurrentRecordEnum.First)
 
     End Function
 

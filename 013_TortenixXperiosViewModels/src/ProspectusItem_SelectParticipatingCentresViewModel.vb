@@ -112,7 +112,7 @@ Public Class ProspectusItem_SelectParticipatingCentresViewModel
   <Core.VSEditor("tblContact", "ContactID")> _
   Public Property ContactID() As System.Guid
     Get
-      If (Core.ViewModels.Bootstrapper.IsDesignMode = True) Then
+      If (Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode = True) Then
         Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
       ElseIf (Me.ItemModel IsNot Nothing) Then
         Return Me.ItemModel.ContactID
@@ -177,7 +177,7 @@ Public Class ProspectusItem_SelectParticipatingCentresViewModel
   <Core.VSEditor("tblContact", "ContactName", MaxLength:=100)> _
   Public Property ContactName() As String
     Get
-      If (Core.ViewModels.Bootstrapper.IsDesignMode = True) Then
+      If (Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode = True) Then
         Return "(ContactName Value)"
       ElseIf (Me.ItemModel IsNot Nothing) Then
         Return Me.ItemModel.ContactName
@@ -245,7 +245,7 @@ Public Class ProspectusItem_SelectParticipatingCentresViewModel
   <Core.VSEditor("", "ProspectusCount")> _
   Public Property ProspectusCount() As Integer?
     Get
-      If (Core.ViewModels.Bootstrapper.IsDesignMode = True) Then
+      If (Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode = True) Then
         Return 1
       ElseIf (Me.ItemModel IsNot Nothing) Then
         Return Me.ItemModel.ProspectusCount
@@ -361,7 +361,7 @@ Public Class ProspectusItem_SelectParticipatingCentresViewModel
   Sub New(ParentCollection As ProspectusItem_SelectParticipatingCentresViewModelCollection, Attach As Boolean)
     ' In design mode the collection argument is ignored: the row is neither linked nor added to
     ' any list.
-    If Core.ViewModels.Bootstrapper.IsDesignMode = False Then
+    If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode = False Then
       Me.ParentListCollection = ParentCollection
       Me.Attached = Attach
 

@@ -66,7 +66,7 @@ Public Class ProspectusItem_SelectParticipatingSchoolsViewModelCollection
     End If
     ' This runs even when the reply failed, so the current record is reset to the first row of
     ' whatever list is held.
-    RefreshCollectionList(Tortenix.Core.DataEnums.SetCurrentRecordEnum.First)
+    RefreshCollectionList(Tortenix.Xperios.Core.DataEnums.SetCurrentRecordEnum.First)
   End Function
 End Class
 Public Class ProspectusItem_SelectParticipatingSchoolsViewModel

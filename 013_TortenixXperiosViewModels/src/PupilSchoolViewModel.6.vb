@@ -635,7 +635,7 @@ Partial Public Class PupilSchoolViewModel
     ''' </summary>
     Public ReadOnly Property IsSchool() As Boolean
         Get
-            Return (Me.PupilSchoolType = ViewModels.PupilSchoolType.School)
+            Return (Me.PupilSchoolType = Tortenix.Core.ViewModels.PupilSchoolType.School)
         End Get
     End Property
 
@@ -669,9 +669,9 @@ Partial Public Class PupilSchoolViewModel
         ' This is set before base initialisation, so whatever the base does during
         ' initialisation already sees the derived type.
         If Me.SchoolID.HasValue Then
-            Me.PupilSchoolType = ViewModels.PupilSchoolType.School
+            Me.PupilSchoolType = Tortenix.Core.ViewModels.PupilSchoolType.School
         Else
-            Me.PupilSchoolType = ViewModels.PupilSchoolType.OtherEducation
+            Me.PupilSchoolType = Tortenix.Core.ViewModels.PupilSchoolType.OtherEducation
         End If
 
         MyBase.InitialiseViewModel()
@@ -685,7 +685,7 @@ Partial Public Class PupilSchoolViewModel
     ''' </summary>
     Public Overrides Function BeforeUpdateUserCodeAsync() As Task(Of ServerReplyContext)
 
-        If (Me.PupilSchoolType = ViewModels.PupilSchoolType.OtherEducation) Then
+        If (Me.PupilSchoolType = Tortenix.Core.ViewModels.PupilSchoolType.OtherEducation) Then
             Me.SchoolID = Nothing
         Else
             Me.EducationEstablishment = ""

@@ -44,7 +44,7 @@ Partial Public Class PupilSchoolViewModel
   Public Property EducationEstablishment As String
     Get
       'If Design then return some text to help
-      If Tortenix.Xperios.Client.Bootstrapper.IsDesignMode Then
+      If Bootstrapper.IsDesignMode Then
         Return "(EducationEstablishment Value)"
       End If
 
@@ -155,7 +155,7 @@ Partial Public Class PupilSchoolViewModel
   Public Property EndDate As Date?
     Get
       'If Design then return some text to help
-      If Tortenix.Xperios.Client.Bootstrapper.IsDesignMode Then
+      If Bootstrapper.IsDesignMode Then
         Return "01-Jan-2000"
       End If
 
@@ -264,7 +264,7 @@ Partial Public Class PupilSchoolViewModel
   Public Property PupilID As Guid
     Get
       'If Design then return some text to help
-      If Tortenix.Xperios.Client.Bootstrapper.IsDesignMode Then
+      If Bootstrapper.IsDesignMode Then
         Return Guid.Parse("00000000-0000-0000-0000-000000000000")
       End If
 
@@ -350,7 +350,7 @@ Partial Public Class PupilSchoolViewModel
   Public Property PupilSchool As Guid
     Get
       'If Design then return some text to help
-      If Tortenix.Xperios.Client.Bootstrapper.IsDesignMode Then
+      If Bootstrapper.IsDesignMode Then
         Return Guid.Parse("00000000-0000-0000-0000-000000000000")
       End If
       If Me.ItemModel IsNot Nothing Then
@@ -433,7 +433,7 @@ Partial Public Class PupilSchoolViewModel
   Public Property SchoolID As Guid?
     Get
       'If Design then return some text to help
-      If Tortenix.Xperios.Client.Bootstrapper.IsDesignMode Then
+      If Bootstrapper.IsDesignMode Then
         Return Guid.Parse("00000000-0000-0000-0000-000000000000")
       End If
       If Me.ItemModel IsNot Nothing Then
@@ -547,7 +547,7 @@ Partial Public Class PupilSchoolViewModel
   Public Property StartDate As Date
     Get
       'If Design then return some text to help
-      If Tortenix.Xperios.Client.Bootstrapper.IsDesignMode Then
+      If Bootstrapper.IsDesignMode Then
         Return "01-Jan-2000"
       End If
       If Me.ItemModel IsNot Nothing Then
@@ -705,7 +705,7 @@ Partial Public Class PupilSchoolViewModel
   Public ReadOnly Property PupilID_PupilNo As Integer
     Get
       'If designing then send a few chars to view
-      If Tortenix.Xperios.Client.Bootstrapper.IsDesignMode Then
+      If Bootstrapper.IsDesignMode Then
         Return 1
       End If
       Dim VM = Me.PupilID_PupilLK
@@ -756,7 +756,7 @@ Partial Public Class PupilSchoolViewModel
   Public ReadOnly Property PupilID_LastName As String
     Get
       'If designing then send a few chars to view
-      If Tortenix.Xperios.Client.Bootstrapper.IsDesignMode Then Return "(LastName Value)"
+      If Bootstrapper.IsDesignMode Then Return "(LastName Value)"
       Dim VM = Me.PupilID_PupilLK
       ' Returns Nothing when there is no pupil lookup, and the visibility check treats that the
       ' same as "".
@@ -802,7 +802,7 @@ Partial Public Class PupilSchoolViewModel
   Public ReadOnly Property PupilID_DietaryNeeds As String
     Get
       'If designing then send a few chars to view
-      If Tortenix.Xperios.Client.Bootstrapper.IsDesignMode Then Return "(DietaryNeeds Value)"
+      If Bootstrapper.IsDesignMode Then Return "(DietaryNeeds Value)"
       Dim VM = Me.PupilID_PupilLK
       If VM Is Nothing Then Return Nothing
       Return VM.DietaryNeeds
@@ -846,7 +846,7 @@ Partial Public Class PupilSchoolViewModel
   Public ReadOnly Property PupilID_MedicalNotes As String
     Get
       'If designing then send a few chars to view
-      If Tortenix.Xperios.Client.Bootstrapper.IsDesignMode Then Return "(MedicalNotes Value)"
+      If Bootstrapper.IsDesignMode Then Return "(MedicalNotes Value)"
       Dim VM = Me.PupilID_PupilLK
       If VM Is Nothing Then Return Nothing
       Return VM.MedicalNotes
@@ -890,7 +890,7 @@ Partial Public Class PupilSchoolViewModel
   Public ReadOnly Property PupilID_MedicalInformationXML As String
     Get
       'If designing then send a few chars to view
-      If Tortenix.Xperios.Client.Bootstrapper.IsDesignMode Then Return "(MedicalInformationXML Value)"
+      If Bootstrapper.IsDesignMode Then Return "(MedicalInformationXML Value)"
       Dim VM = Me.PupilID_PupilLK
       If VM Is Nothing Then Return Nothing
       Return VM.MedicalInformationXML
@@ -946,7 +946,7 @@ Partial Public Class PupilSchoolViewModel
   Public ReadOnly Property PupilID_UPID As String
     Get
       'If designing then send a few chars to view
-      If Tortenix.Xperios.Client.Bootstrapper.IsDesignMode Then Return "(UPID Value)"
+      If Bootstrapper.IsDesignMode Then Return "(UPID Value)"
       Dim VM = Me.PupilID_PupilLK
       If VM Is Nothing Then Return Nothing
       Return VM.UPID
@@ -990,7 +990,7 @@ Partial Public Class PupilSchoolViewModel
   Public ReadOnly Property PupilID_SEND As Boolean
     Get
       'If designing then send a few chars to view
-      If Tortenix.Xperios.Client.Bootstrapper.IsDesignMode Then Return False
+      If Bootstrapper.IsDesignMode Then Return False
       Dim VM = Me.PupilID_PupilLK
       ' For a Boolean, Nothing converts to False, so a missing pupil lookup reads as False.
       If VM Is Nothing Then Return Nothing
@@ -1037,7 +1037,7 @@ Partial Public Class PupilSchoolViewModel
   Public ReadOnly Property PupilID_LookedAfterChild As Boolean
     Get
       'If designing then send a few chars to view
-      If Tortenix.Xperios.Client.Bootstrapper.IsDesignMode Then Return False
+      If Bootstrapper.IsDesignMode Then Return False
       Dim VM = Me.PupilID_PupilLK
       ' For a Boolean, Nothing converts to False, so a missing pupil lookup reads as False.
       If VM Is Nothing Then Return Nothing

@@ -100,7 +100,7 @@ Partial Public Class PupilViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' In Search mode an empty date is hidden and only filled dates are shown. In
                     ' every other mode the field shows whether empty or not.
-                    If Me.ViewMode = Core.ViewModeEnum.Search Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Search Then
                         If Me.ConsentDate4.HasValue = False Then Return False
                         Return True
                     Else
@@ -208,7 +208,7 @@ Partial Public Class PupilViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Core.ViewModeEnum.Search Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Search Then
                         ' In Search mode an empty date is hidden.
                         If Me.ConsentDate5.HasValue = False Then Return False
                         Return True
@@ -307,7 +307,7 @@ Partial Public Class PupilViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Core.ViewModeEnum.Search Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Search Then
                         ' In Search mode an empty date is hidden.
                         If Me.ConsentDate6.HasValue = False Then Return False
                         Return True
@@ -375,7 +375,7 @@ Partial Public Class PupilViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' A Boolean has no empty state, so unlike the date fields, Search mode does
                     ' not hide an unset flag. Both branches show it.
-                    If Me.ViewMode = Core.ViewModeEnum.Search Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Search Then
                         Return True
                     Else
                         Return True
@@ -437,7 +437,7 @@ Partial Public Class PupilViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' Shown in every mode when no visibility rule is set.
-                    If Me.ViewMode = Core.ViewModeEnum.Search Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Search Then
                         Return True
                     Else
                         Return True
@@ -498,7 +498,7 @@ Partial Public Class PupilViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' Shown in every mode when no visibility rule is set.
-                    If Me.ViewMode = Core.ViewModeEnum.Search Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Search Then
                         Return True
                     Else
                         Return True
@@ -559,7 +559,7 @@ Partial Public Class PupilViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' Shown in every mode when no visibility rule is set.
-                    If Me.ViewMode = Core.ViewModeEnum.Search Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Search Then
                         Return True
                     Else
                         Return True
@@ -620,7 +620,7 @@ Partial Public Class PupilViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' Shown in every mode when no visibility rule is set.
-                    If Me.ViewMode = Core.ViewModeEnum.Search Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Search Then
                         Return True
                     Else
                         Return True
@@ -681,7 +681,7 @@ Partial Public Class PupilViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' Shown in every mode when no visibility rule is set.
-                    If Me.ViewMode = Core.ViewModeEnum.Search Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Search Then
                         Return True
                     Else
                         Return True
@@ -775,7 +775,7 @@ Partial Public Class PupilViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Core.ViewModeEnum.Search Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Search Then
                         ' In Search mode an empty ID is hidden.
                         If Me.Contact1ID.HasValue = False Then Return False
                         Return True

@@ -62,7 +62,7 @@ Partial Public Class PurchaseViewModel
             ' A user-supplied label takes priority. Otherwise the language table is looked up by
             ' field name, with the English text as fallback.
             If UserGetLabelDsc("DeliveryRequired", retVal) Then Return retVal
-            Return Core.XperiosLanguage.GetLanguageString("DeliveryRequired", "Delivery Required")
+            Return XperiosLanguage.GetLanguageString("DeliveryRequired", "Delivery Required")
         End Get
     End Property
     ''' <summary>
@@ -102,7 +102,7 @@ Partial Public Class PurchaseViewModel
             ' text is used instead.
             Dim retVal As String = UserDefinedToolTip("DeliveryRequired")
             If retVal = "" Then
-                Return Core.XperiosLanguage.GetLanguageString("DeliveryRequired_ToolTip", "Enter Delivery Required")
+                Return XperiosLanguage.GetLanguageString("DeliveryRequired_ToolTip", "Enter Delivery Required")
             Else
                 Return retVal
             End If
@@ -170,7 +170,7 @@ Partial Public Class PurchaseViewModel
         Get
             Dim retVal As String = ""
             If UserGetLabelDsc("Discount", retVal) Then Return retVal
-            Return Core.XperiosLanguage.GetLanguageString("Discount", "Discount")
+            Return XperiosLanguage.GetLanguageString("Discount", "Discount")
         End Get
     End Property
     ''' <summary>
@@ -204,7 +204,7 @@ Partial Public Class PurchaseViewModel
         Get
             Dim retVal As String = UserDefinedToolTip("Discount")
             If retVal = "" Then
-                Return Core.XperiosLanguage.GetLanguageString("Discount_ToolTip", "Enter Discount")
+                Return XperiosLanguage.GetLanguageString("Discount_ToolTip", "Enter Discount")
             Else
                 Return retVal
             End If
@@ -260,7 +260,7 @@ Partial Public Class PurchaseViewModel
             If UserGetLabelDsc("DiscountDsc", retVal) Then Return retVal
             ' The fallback label is "Discount", the same text as the Discount field, so the two
             ' are told apart only when a language entry or user label is set.
-            Return Core.XperiosLanguage.GetLanguageString("DiscountDsc", "Discount")
+            Return XperiosLanguage.GetLanguageString("DiscountDsc", "Discount")
         End Get
     End Property
     ''' <summary>
@@ -294,7 +294,7 @@ Partial Public Class PurchaseViewModel
         Get
             Dim retVal As String = UserDefinedToolTip("DiscountDsc")
             If retVal = "" Then
-                Return Core.XperiosLanguage.GetLanguageString("DiscountDsc_ToolTip", "Enter Discount")
+                Return XperiosLanguage.GetLanguageString("DiscountDsc_ToolTip", "Enter Discount")
             Else
                 Return retVal
             End If
@@ -371,7 +371,7 @@ Partial Public Class PurchaseViewModel
         Get
             Dim retVal As String = ""
             If UserGetLabelDsc("FinishDate", retVal) Then Return retVal
-            Return Core.XperiosLanguage.GetLanguageString("FinishDate", "Finish Date")
+            Return XperiosLanguage.GetLanguageString("FinishDate", "Finish Date")
         End Get
     End Property
     ''' <summary>
@@ -433,7 +433,7 @@ Partial Public Class PurchaseViewModel
         Get
             Dim retVal As String = UserDefinedToolTip("FinishDate")
             If retVal = "" Then
-                Return Core.XperiosLanguage.GetLanguageString("FinishDate_ToolTip", "Enter Finish Date")
+                Return XperiosLanguage.GetLanguageString("FinishDate_ToolTip", "Enter Finish Date")
             Else
                 Return retVal
             End If
@@ -487,7 +487,7 @@ Partial Public Class PurchaseViewModel
         Get
             Dim retVal As String = ""
             If UserGetLabelDsc("Narrative", retVal) Then Return retVal
-            Return Core.XperiosLanguage.GetLanguageString("Narrative", "Narrative")
+            Return XperiosLanguage.GetLanguageString("Narrative", "Narrative")
         End Get
     End Property
     ''' <summary>
@@ -521,7 +521,7 @@ Partial Public Class PurchaseViewModel
         Get
             Dim retVal As String = UserDefinedToolTip("Narrative")
             If retVal = "" Then
-                Return Core.XperiosLanguage.GetLanguageString("Narrative_ToolTip", "Enter Narrative")
+                Return XperiosLanguage.GetLanguageString("Narrative_ToolTip", "Enter Narrative")
             Else
                 Return retVal
             End If
@@ -575,7 +575,7 @@ Partial Public Class PurchaseViewModel
         Get
             Dim retVal As String = ""
             If UserGetLabelDsc("Notes", retVal) Then Return retVal
-            Return Core.XperiosLanguage.GetLanguageString("Notes", "Notes")
+            Return XperiosLanguage.GetLanguageString("Notes", "Notes")
         End Get
     End Property
     ''' <summary>
@@ -609,7 +609,7 @@ Partial Public Class PurchaseViewModel
         Get
             Dim retVal As String = UserDefinedToolTip("Notes")
             If retVal = "" Then
-                Return Core.XperiosLanguage.GetLanguageString("Notes_ToolTip", "Enter Notes")
+                Return XperiosLanguage.GetLanguageString("Notes_ToolTip", "Enter Notes")
             Else
                 Return retVal
             End If
@@ -682,7 +682,7 @@ Partial Public Class PurchaseViewModel
         Get
             Dim retVal As String = ""
             If UserGetLabelDsc("OfferDate", retVal) Then Return retVal
-            Return Core.XperiosLanguage.GetLanguageString("OfferDate", "Offer Date")
+            Return XperiosLanguage.GetLanguageString("OfferDate", "Offer Date")
         End Get
     End Property
     ''' <summary>
@@ -744,7 +744,7 @@ Partial Public Class PurchaseViewModel
         Get
             Dim retVal As String = UserDefinedToolTip("OfferDate")
             If retVal = "" Then
-                Return Core.XperiosLanguage.GetLanguageString("OfferDate_ToolTip", "Enter Offer Date")
+                Return XperiosLanguage.GetLanguageString("OfferDate_ToolTip", "Enter Offer Date")
             Else
                 Return retVal
             End If
@@ -806,7 +806,7 @@ Partial Public Class PurchaseViewModel
         Get
             Dim retVal As String = ""
             If UserGetLabelDsc("PupilID", retVal) Then Return retVal
-            Return Core.XperiosLanguage.GetLanguageString("PupilID", "Pupil ID")
+            Return XperiosLanguage.GetLanguageString("PupilID", "Pupil ID")
         End Get
     End Property
     ''' <summary>
@@ -865,7 +865,7 @@ Partial Public Class PurchaseViewModel
         Get
             Dim retVal As String = UserDefinedToolTip("PupilID")
             If retVal = "" Then
-                Return Core.XperiosLanguage.GetLanguageString("PupilID_ToolTip", "Enter Pupil ID")
+                Return XperiosLanguage.GetLanguageString("PupilID_ToolTip", "Enter Pupil ID")
             Else
                 Return retVal
             End If
@@ -920,7 +920,7 @@ Partial Public Class PurchaseViewModel
         Get
             Dim retVal As String = ""
             If UserGetLabelDsc("PurchaseID", retVal) Then Return retVal
-            Return Core.XperiosLanguage.GetLanguageString("PurchaseID", "Purchase ID")
+            Return XperiosLanguage.GetLanguageString("PurchaseID", "Purchase ID")
         End Get
     End Property
     ''' <summary>
@@ -954,7 +954,7 @@ Partial Public Class PurchaseViewModel
         Get
             Dim retVal As String = UserDefinedToolTip("PurchaseID")
             If retVal = "" Then
-                Return Core.XperiosLanguage.GetLanguageString("PurchaseID_ToolTip", "Enter Purchase ID")
+                Return XperiosLanguage.GetLanguageString("PurchaseID_ToolTip", "Enter Purchase ID")
             Else
                 Return retVal
             End If
@@ -1007,7 +1007,7 @@ Partial Public Class PurchaseViewModel
         Get
             Dim retVal As String = ""
             If UserGetLabelDsc("Quantity", retVal) Then Return retVal
-            Return Core.XperiosLanguage.GetLanguageString("Quantity", "Quantity")
+            Return XperiosLanguage.GetLanguageString("Quantity", "Quantity")
         End Get
     End Property
     ''' <summary>
@@ -1041,7 +1041,7 @@ Partial Public Class PurchaseViewModel
         Get
             Dim retVal As String = UserDefinedToolTip("Quantity")
             If retVal = "" Then
-                Return Core.XperiosLanguage.GetLanguageString("Quantity_ToolTip", "Enter Quantity")
+                Return XperiosLanguage.GetLanguageString("Quantity_ToolTip", "Enter Quantity")
             Else
                 Return retVal
             End If
@@ -1094,7 +1094,7 @@ Partial Public Class PurchaseViewModel
         Get
             Dim retVal As String = ""
             If UserGetLabelDsc("ResourceGroup", retVal) Then Return retVal
-            Return Core.XperiosLanguage.GetLanguageString("ResourceGroup", "Resource Group")
+            Return XperiosLanguage.GetLanguageString("ResourceGroup", "Resource Group")
         End Get
     End Property
     ''' <summary>

@@ -20,7 +20,7 @@ Partial Public Class PurchaseViewModel
             ' The design-mode test runs before the lookup. The designer therefore gets sample
             ' text without needing a pupil record, and a non-empty value that makes the
             ' Edit-mode visibility check show the field.
-            If Core.Bootstrapper.IsDesignMode = True Then Return "(Pronouns Value)"
+            If Bootstrapper.IsDesignMode = True Then Return "(Pronouns Value)"
             Dim mVM As LKPupilViewModel
             mVM = Me.PupilID_PupilLK
             ' An unlinked pupil is not an error here. The getter returns Nothing, and callers
@@ -98,7 +98,7 @@ Partial Public Class PurchaseViewModel
     <Xperios.Core.VSEditor("tblPupil", "GenderSelfIdentify", MaxLength:=30)>
     Public ReadOnly Property PupilID_GenderSelfIdentify As String
         Get
-            If Core.Bootstrapper.IsDesignMode = True Then Return "(GenderSelfIdentify Value)"
+            If Bootstrapper.IsDesignMode = True Then Return "(GenderSelfIdentify Value)"
             Dim mVM As LKPupilViewModel
             mVM = Me.PupilID_PupilLK
             If mVM IsNot Nothing Then
@@ -165,7 +165,7 @@ Partial Public Class PurchaseViewModel
     <Xperios.Core.VSEditor("tblPupil", "EthnicitySelfIdentify", MaxLength:=30)>
     Public ReadOnly Property PupilID_EthnicitySelfIdentify As String
         Get
-            If Core.Bootstrapper.IsDesignMode = True Then Return "(EthnicitySelfIdentify Value)"
+            If Bootstrapper.IsDesignMode = True Then Return "(EthnicitySelfIdentify Value)"
             Dim mVM As LKPupilViewModel
             mVM = Me.PupilID_PupilLK
             If mVM IsNot Nothing Then
@@ -233,7 +233,7 @@ Partial Public Class PurchaseViewModel
     Public ReadOnly Property PupilID_FSM As Boolean
         Get
             ' Design mode returns False, so the designer shows an unticked flag.
-            If Core.Bootstrapper.IsDesignMode = True Then Return False
+            If Bootstrapper.IsDesignMode = True Then Return False
             Dim mVM As LKPupilViewModel
             mVM = Me.PupilID_PupilLK
             If mVM IsNot Nothing Then
@@ -299,7 +299,7 @@ Partial Public Class PurchaseViewModel
     <Xperios.Core.VSEditor("tblPupil", "PupilPremium")>
     Public ReadOnly Property PupilID_PupilPremium As Boolean
         Get
-            If Core.Bootstrapper.IsDesignMode = True Then Return False
+            If Bootstrapper.IsDesignMode = True Then Return False
             Dim mVM As LKPupilViewModel
             mVM = Me.PupilID_PupilLK
             If mVM IsNot Nothing Then
@@ -362,7 +362,7 @@ Partial Public Class PurchaseViewModel
         Get
             ' CDate parses this text using the current culture's rules. The design-mode sample
             ' date is therefore produced by that parse, not by a date literal.
-            If Core.Bootstrapper.IsDesignMode = True Then Return CDate("01-Jan-2000")
+            If Bootstrapper.IsDesignMode = True Then Return CDate("01-Jan-2000")
             Dim mVM As LKPupilViewModel
             mVM = Me.PupilID_PupilLK
             If mVM IsNot Nothing Then
@@ -460,7 +460,7 @@ Partial Public Class PurchaseViewModel
     <Xperios.Core.VSEditor("tblPupil", "ConsentDate2")>
     Public ReadOnly Property PupilID_ConsentDate2 As Date?
         Get
-            If Core.Bootstrapper.IsDesignMode = True Then Return CDate("01-Jan-2000")
+            If Bootstrapper.IsDesignMode = True Then Return CDate("01-Jan-2000")
             Dim mVM As LKPupilViewModel
             mVM = Me.PupilID_PupilLK
             If mVM IsNot Nothing Then
@@ -539,7 +539,7 @@ Partial Public Class PurchaseViewModel
     <Xperios.Core.VSEditor("tblPupil", "ConsentDate3")>
     Public ReadOnly Property PupilID_ConsentDate3 As Date?
         Get
-            If Core.Bootstrapper.IsDesignMode = True Then Return CDate("01-Jan-2000")
+            If Bootstrapper.IsDesignMode = True Then Return CDate("01-Jan-2000")
             Dim mVM As LKPupilViewModel
             mVM = Me.PupilID_PupilLK
             If mVM IsNot Nothing Then
@@ -618,7 +618,7 @@ Partial Public Class PurchaseViewModel
     <Xperios.Core.VSEditor("tblPupil", "ConsentDate4")>
     Public ReadOnly Property PupilID_ConsentDate4 As Date?
         Get
-            If Core.Bootstrapper.IsDesignMode = True Then Return CDate("01-Jan-2000")
+            If Bootstrapper.IsDesignMode = True Then Return CDate("01-Jan-2000")
             Dim mVM As LKPupilViewModel
             mVM = Me.PupilID_PupilLK
             If mVM IsNot Nothing Then
@@ -697,7 +697,7 @@ Partial Public Class PurchaseViewModel
     <Xperios.Core.VSEditor("tblPupil", "ConsentDate5")>
     Public ReadOnly Property PupilID_ConsentDate5 As Date?
         Get
-            If Core.Bootstrapper.IsDesignMode = True Then Return CDate("01-Jan-2000")
+            If Bootstrapper.IsDesignMode = True Then Return CDate("01-Jan-2000")
             Dim mVM As LKPupilViewModel
             mVM = Me.PupilID_PupilLK
             If mVM IsNot Nothing Then
@@ -776,7 +776,7 @@ Partial Public Class PurchaseViewModel
     <Xperios.Core.VSEditor("tblPupil", "ConsentDate6")>
     Public ReadOnly Property PupilID_ConsentDate6 As Date?
         Get
-            If Core.Bootstrapper.IsDesignMode = True Then Return CDate("01-Jan-2000")
+            If Bootstrapper.IsDesignMode = True Then Return CDate("01-Jan-2000")
             Dim mVM As LKPupilViewModel
             mVM = Me.PupilID_PupilLK
             If mVM IsNot Nothing Then
@@ -856,7 +856,7 @@ Partial Public Class PurchaseViewModel
     <Xperios.Core.VSEditor("tblPupil", "ConsentGiven1")>
     Public ReadOnly Property PupilID_ConsentGiven1 As Boolean
         Get
-            If Core.Bootstrapper.IsDesignMode = True Then Return False
+            If Bootstrapper.IsDesignMode = True Then Return False
             Dim mVM As LKPupilViewModel
             mVM = Me.PupilID_PupilLK
             If mVM IsNot Nothing Then
@@ -918,7 +918,7 @@ Partial Public Class PurchaseViewModel
     <Xperios.Core.VSEditor("tblPupil", "ConsentGiven2")>
     Public ReadOnly Property PupilID_ConsentGiven2 As Boolean
         Get
-            If Core.Bootstrapper.IsDesignMode = True Then Return False
+            If Bootstrapper.IsDesignMode = True Then Return False
             Dim mVM As LKPupilViewModel
             mVM = Me.PupilID_PupilLK
             If mVM IsNot Nothing Then
@@ -975,7 +975,7 @@ Partial Public Class PurchaseViewModel
     <Xperios.Core.VSEditor("tblPupil", "ConsentGiven3")>
     Public ReadOnly Property PupilID_ConsentGiven3 As Boolean
         Get
-            If Core.Bootstrapper.IsDesignMode = True Then Return False
+            If Bootstrapper.IsDesignMode = True Then Return False
             Dim mVM As LKPupilViewModel
             mVM = Me.PupilID_PupilLK
             If mVM IsNot Nothing Then
@@ -1032,7 +1032,7 @@ Partial Public Class PurchaseViewModel
     <Xperios.Core.VSEditor("tblPupil", "ConsentGiven4")>
     Public ReadOnly Property PupilID_ConsentGiven4 As Boolean
         Get
-            If Core.Bootstrapper.IsDesignMode = True Then Return False
+            If Bootstrapper.IsDesignMode = True Then Return False
             Dim mVM As LKPupilViewModel
             mVM = Me.PupilID_PupilLK
             If mVM IsNot Nothing Then
@@ -1090,7 +1090,7 @@ Partial Public Class PurchaseViewModel
     <Xperios.Core.VSEditor("tblPupil", "ConsentGiven5")>
     Public ReadOnly Property PupilID_ConsentGiven5 As Boolean
         Get
-            If Core.Bootstrapper.IsDesignMode = True Then Return False
+            If Bootstrapper.IsDesignMode = True Then Return False
             Dim mVM As LKPupilViewModel
             mVM = Me.PupilID_PupilLK
             If mVM IsNot Nothing Then
@@ -1147,7 +1147,7 @@ Partial Public Class PurchaseViewModel
     <Xperios.Core.VSEditor("tblPupil", "ConsentGiven6")>
     Public ReadOnly Property PupilID_ConsentGiven6 As Boolean
         Get
-            If Core.Bootstrapper.IsDesignMode = True Then Return False
+            If Bootstrapper.IsDesignMode = True Then Return False
             Dim mVM As LKPupilViewModel
             mVM = Me.PupilID_PupilLK
             If mVM IsNot Nothing Then
@@ -1205,7 +1205,7 @@ Partial Public Class PurchaseViewModel
     <Xperios.Core.VSEditor("tblPupil", "DoctorsName", MaxLength:=256)>
     Public ReadOnly Property PupilID_DoctorsName As String
         Get
-            If Core.Bootstrapper.IsDesignMode = True Then Return "(DoctorsName Value)"
+            If Bootstrapper.IsDesignMode = True Then Return "(DoctorsName Value)"
             Dim mVM As LKPupilViewModel
             mVM = Me.PupilID_PupilLK
             If mVM IsNot Nothing Then
@@ -1271,7 +1271,7 @@ Partial Public Class PurchaseViewModel
     <Xperios.Core.VSEditor("tblPupil", "DoctorsSurgery", MaxLength:=256)>
     Public ReadOnly Property PupilID_DoctorsSurgery As String
         Get
-            If Core.Bootstrapper.IsDesignMode = True Then Return "(DoctorsSurgery Value)"
+            If Bootstrapper.IsDesignMode = True Then Return "(DoctorsSurgery Value)"
             Dim mVM As LKPupilViewModel
             mVM = Me.PupilID_PupilLK
             If mVM IsNot Nothing Then
@@ -1336,7 +1336,7 @@ Partial Public Class PurchaseViewModel
     <Xperios.Core.VSEditor("tblPupil", "DoctorsAddress", MaxLength:=1000)>
     Public ReadOnly Property PupilID_DoctorsAddress As String
         Get
-            If Core.Bootstrapper.IsDesignMode = True Then Return "(DoctorsAddress Value)"
+            If Bootstrapper.IsDesignMode = True Then Return "(DoctorsAddress Value)"
             Dim mVM As LKPupilViewModel
             mVM = Me.PupilID_PupilLK
             If mVM IsNot Nothing Then

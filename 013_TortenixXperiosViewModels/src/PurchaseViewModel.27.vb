@@ -72,7 +72,7 @@ Partial Public Class PurchaseViewModel
         Get
             ' In design mode a fixed placeholder is returned, so the designer renders text without
             ' a loaded service type.
-            If Core.Utilities.Bootstrapper.IsDesignMode() = True Then
+            If Bootstrapper.IsDesignMode() = True Then
                 Return "(DelegateType1 Value)"
             Else
                 ' The value is read through ServiceType_ServiceTypeLK on every get and nothing is
@@ -122,7 +122,7 @@ Partial Public Class PurchaseViewModel
     <VSEditor("tblServiceType", "DelegateType2", MaxLength:=50)> _
     Public ReadOnly Property ServiceType_DelegateType2 As String
         Get
-            If Core.Utilities.Bootstrapper.IsDesignMode() = True Then
+            If Bootstrapper.IsDesignMode() = True Then
                 Return "(DelegateType2 Value)"
             Else
                 Dim obj = Me.[ServiceType_ServiceTypeLK]
@@ -168,7 +168,7 @@ Partial Public Class PurchaseViewModel
     <VSEditor("tblServiceType", "DelegateType3", MaxLength:=50)> _
     Public ReadOnly Property ServiceType_DelegateType3 As String
         Get
-            If Core.Utilities.Bootstrapper.IsDesignMode() = True Then
+            If Bootstrapper.IsDesignMode() = True Then
                 Return "(DelegateType3 Value)"
             Else
                 Dim obj = Me.[ServiceType_ServiceTypeLK]
@@ -208,7 +208,7 @@ Partial Public Class PurchaseViewModel
     <VSEditor("tblServiceType", "DelegateType4", MaxLength:=50)> _
     Public ReadOnly Property ServiceType_DelegateType4 As String
         Get
-            If Core.Utilities.Bootstrapper.IsDesignMode() = True Then
+            If Bootstrapper.IsDesignMode() = True Then
                 Return "(DelegateType4 Value)"
             Else
                 Dim obj = Me.[ServiceType_ServiceTypeLK]
@@ -248,7 +248,7 @@ Partial Public Class PurchaseViewModel
     <VSEditor("tblServiceType", "ShowInCatalog")> _
     Public ReadOnly Property ServiceType_ShowInCatalog As Boolean
         Get
-            If Core.Utilities.Bootstrapper.IsDesignMode() = True Then
+            If Bootstrapper.IsDesignMode() = True Then
                 Return False
             Else
                 Dim obj = Me.[ServiceType_ServiceTypeLK]
@@ -290,7 +290,7 @@ Partial Public Class PurchaseViewModel
     <VSEditor("tblServiceType", "NoteOfInterestArea")> _
     Public ReadOnly Property ServiceType_NoteOfInterestArea As Guid?
         Get
-            If Core.Utilities.Bootstrapper.IsDesignMode() = True Then
+            If Bootstrapper.IsDesignMode() = True Then
                 ' Design mode returns a non-null Guid, so the Editing check below treats the field
                 ' as set in the designer.
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
@@ -334,7 +334,7 @@ Partial Public Class PurchaseViewModel
     <VSEditor("tblServiceType", "RequestAdditionalContactsIfAdult")> _
     Public ReadOnly Property ServiceType_RequestAdditionalContactsIfAdult As Boolean
         Get
-            If Core.Utilities.Bootstrapper.IsDesignMode() = True Then
+            If Bootstrapper.IsDesignMode() = True Then
                 Return False
             Else
                 Dim obj = Me.[ServiceType_ServiceTypeLK]
@@ -377,7 +377,7 @@ Partial Public Class PurchaseViewModel
     <VSEditor("tblServiceType", "MultiActivityDiscountType", MaxLength:=1)> _
     Public ReadOnly Property ServiceType_MultiActivityDiscountType As String
         Get
-            If Core.Utilities.Bootstrapper.IsDesignMode() = True Then
+            If Bootstrapper.IsDesignMode() = True Then
                 ' Design mode returns "N", so the designer shows the None option and the Editing
                 ' rule treats the value as set.
                 Return "N"
@@ -492,7 +492,7 @@ Partial Public Class PurchaseViewModel
         Get
             ' With 1 here, the Editing rule keeps the field visible in the designer, where a 0
             ' would hide it.
-            If Core.Utilities.Bootstrapper.IsDesignMode() = True Then
+            If Bootstrapper.IsDesignMode() = True Then
                 Return 1
             Else
                 Dim obj = Me.[ServiceType_ServiceTypeLK]
@@ -550,7 +550,7 @@ Partial Public Class PurchaseViewModel
     <VSEditor("tblServiceType", "MultiActivityAdultDiscount")> _
     Public ReadOnly Property ServiceType_MultiActivityAdultDiscount As Single
         Get
-            If Core.Utilities.Bootstrapper.IsDesignMode() = True Then
+            If Bootstrapper.IsDesignMode() = True Then
                 Return 1
             Else
                 Dim obj = Me.[ServiceType_ServiceTypeLK]
@@ -604,7 +604,7 @@ Partial Public Class PurchaseViewModel
     <VSEditor("tblServiceType", "MultiActivityDiscountMaxNo")> _
     Public ReadOnly Property ServiceType_MultiActivityDiscountMaxNo As Integer
         Get
-            If Core.Utilities.Bootstrapper.IsDesignMode() = True Then
+            If Bootstrapper.IsDesignMode() = True Then
                 Return 1
             Else
                 Dim obj = Me.[ServiceType_ServiceTypeLK]
@@ -652,7 +652,7 @@ Partial Public Class PurchaseViewModel
     <VSEditor("tblServiceType", "SendWithdrawalEmail")> _
     Public ReadOnly Property ServiceType_SendWithdrawalEmail As Boolean
         Get
-            If Core.Utilities.Bootstrapper.IsDesignMode() = True Then
+            If Bootstrapper.IsDesignMode() = True Then
                 Return False
             Else
                 Dim obj = Me.[ServiceType_ServiceTypeLK]
@@ -694,7 +694,7 @@ Partial Public Class PurchaseViewModel
     <VSEditor("tblServiceType", "SendTransferEmail")> _
     Public ReadOnly Property ServiceType_SendTransferEmail As Boolean
         Get
-            If Core.Utilities.Bootstrapper.IsDesignMode() = True Then
+            If Bootstrapper.IsDesignMode() = True Then
                 Return False
             Else
                 Dim obj = Me.[ServiceType_ServiceTypeLK]
@@ -732,7 +732,7 @@ Partial Public Class PurchaseViewModel
     <VSEditor("tblServiceType", "SendNextLessonEmail")> _
     Public ReadOnly Property ServiceType_SendNextLessonEmail As Boolean
         Get
-            If Core.Utilities.Bootstrapper.IsDesignMode() = True Then
+            If Bootstrapper.IsDesignMode() = True Then
                 Return False
             Else
                 Dim obj = Me.[ServiceType_ServiceTypeLK]
@@ -770,7 +770,7 @@ Partial Public Class PurchaseViewModel
     <VSEditor("tblServiceType", "SendWithdrawalAndTransferToTeacherEmail")> _
     Public ReadOnly Property ServiceType_SendWithdrawalAndTransferToTeacherEmail As Boolean
         Get
-            If Core.Utilities.Bootstrapper.IsDesignMode() = True Then
+            If Bootstrapper.IsDesignMode() = True Then
                 Return False
             Else
                 Dim obj = Me.[ServiceType_ServiceTypeLK]
@@ -810,7 +810,7 @@ Partial Public Class PurchaseViewModel
     <VSEditor("tblServiceType", "SendResourceAssignedEmail")> _
     Public ReadOnly Property ServiceType_SendResourceAssignedEmail As Boolean
         Get
-            If Core.Utilities.Bootstrapper.IsDesignMode() = True Then
+            If Bootstrapper.IsDesignMode() = True Then
                 Return False
             Else
                 Dim obj = Me.[ServiceType_ServiceTypeLK]
@@ -850,7 +850,7 @@ Partial Public Class PurchaseViewModel
     Public ReadOnly Property ServiceType_ResourceServiceType As Guid?
         Get
             ' Design mode returns a non-null Guid, so the designer treats the field as set.
-            If Core.Utilities.Bootstrapper.IsDesignMode() = True Then
+            If Bootstrapper.IsDesignMode() = True Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
                 Dim obj = Me.[ServiceType_ServiceTypeLK]
@@ -897,7 +897,7 @@ Partial Public Class PurchaseViewModel
     <VSEditor("tblServiceType", "AssignmentInfo", MaxLength:=4000)> _
     Public ReadOnly Property ServiceType_AssignmentInfo As String
         Get
-            If Core.Utilities.Bootstrapper.IsDesignMode() = True Then
+            If Bootstrapper.IsDesignMode() = True Then
                 Return "(AssignmentInfo Value)"
             Else
                 Dim obj = Me.[ServiceType_ServiceTypeLK]

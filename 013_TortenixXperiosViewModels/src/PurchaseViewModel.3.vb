@@ -130,13 +130,13 @@ Partial Public Class PurchaseViewModel
                Return True
             Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                Select Case ViewMode
-                  Case Xperios.Core.ViewModeEnum.List
+                  Case TortenixCoreEnums.ViewModeEnum.List
                      If Not ResourceType.HasValue Then
                         Return False
                      Else
                         Return True
                      End If
-                  Case Xperios.Core.ViewModeEnum.Design
+                  Case TortenixCoreEnums.ViewModeEnum.Design
                      Return True
                End Select
             Case Else
@@ -211,11 +211,11 @@ Partial Public Class PurchaseViewModel
                Return True
             Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                Select Case ViewMode
-                  Case Xperios.Core.ViewModeEnum.List
+                  Case TortenixCoreEnums.ViewModeEnum.List
                      ' Unlike the optional fields, ServiceType shows in List view whatever its
                      ' value, and its setter raises no visibility notification.
                      Return True
-                  Case Xperios.Core.ViewModeEnum.Design
+                  Case TortenixCoreEnums.ViewModeEnum.Design
                      Return True
                End Select
             Case Else
@@ -332,13 +332,13 @@ Partial Public Class PurchaseViewModel
                Return True
             Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                Select Case ViewMode
-                  Case Xperios.Core.ViewModeEnum.List
+                  Case TortenixCoreEnums.ViewModeEnum.List
                      If Not StartDate.HasValue Then
                         Return False
                      Else
                         Return True
                      End If
-                  Case Xperios.Core.ViewModeEnum.Design
+                  Case TortenixCoreEnums.ViewModeEnum.Design
                      Return True
                End Select
             Case Else
@@ -436,7 +436,7 @@ Partial Public Class PurchaseViewModel
                Return True
             Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                Select Case ViewMode
-                  Case Xperios.Core.ViewModeEnum.List
+                  Case TortenixCoreEnums.ViewModeEnum.List
                      ' In Visual Basic a Nothing string compares equal to "", so a Status of
                      ' Nothing also hides the field in List view.
                      If Status = "" Then
@@ -444,7 +444,7 @@ Partial Public Class PurchaseViewModel
                      Else
                         Return True
                      End If
-                  Case Xperios.Core.ViewModeEnum.Design
+                  Case TortenixCoreEnums.ViewModeEnum.Design
                      Return True
                End Select
             Case Else
@@ -537,7 +537,7 @@ Partial Public Class PurchaseViewModel
                Return True
             Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                Select Case ViewMode
-                  Case Xperios.Core.ViewModeEnum.List
+                  Case TortenixCoreEnums.ViewModeEnum.List
                      ' A Tags value of Nothing compares equal to "" as well, so in List view it is
                      ' hidden just like empty text.
                      If Tags = "" Then
@@ -545,7 +545,7 @@ Partial Public Class PurchaseViewModel
                      Else
                         Return True
                      End If
-                  Case Xperios.Core.ViewModeEnum.Design
+                  Case TortenixCoreEnums.ViewModeEnum.Design
                      Return True
                End Select
             Case Else
@@ -645,13 +645,13 @@ Partial Public Class PurchaseViewModel
                Return True
             Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                Select Case ViewMode
-                  Case Xperios.Core.ViewModeEnum.List
+                  Case TortenixCoreEnums.ViewModeEnum.List
                      If Not Term1InvoiceLineID.HasValue Then
                         Return False
                      Else
                         Return True
                      End If
-                  Case Xperios.Core.ViewModeEnum.Design
+                  Case TortenixCoreEnums.ViewModeEnum.Design
                      Return True
                End Select
             Case Else
@@ -748,13 +748,13 @@ Partial Public Class PurchaseViewModel
                Return True
             Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                Select Case ViewMode
-                  Case Xperios.Core.ViewModeEnum.List
+                  Case TortenixCoreEnums.ViewModeEnum.List
                      If Not Term2InvoiceLineID.HasValue Then
                         Return False
                      Else
                         Return True
                      End If
-                  Case Xperios.Core.ViewModeEnum.Design
+                  Case TortenixCoreEnums.ViewModeEnum.Design
                      Return True
                End Select
             Case Else
@@ -851,13 +851,13 @@ Partial Public Class PurchaseViewModel
                Return True
             Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                Select Case ViewMode
-                  Case Xperios.Core.ViewModeEnum.List
+                  Case TortenixCoreEnums.ViewModeEnum.List
                      If Not Term3InvoiceLineID.HasValue Then
                         Return False
                      Else
                         Return True
                      End If
-                  Case Xperios.Core.ViewModeEnum.Design
+                  Case TortenixCoreEnums.ViewModeEnum.Design
                      Return True
                End Select
             Case Else

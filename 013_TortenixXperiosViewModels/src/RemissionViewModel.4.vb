@@ -29,9 +29,9 @@ Partial Public Class RemissionViewModel
             ' Visibility is decided in a fixed order. A user rule of Hide or Show wins outright,
             ' and only Notspecified falls through to the view-mode rule below.
             Select Case Me.UserCodeCheckVisibility("ServiceType_DelegateType3")
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
                         Case TortenixCoreEnums.ViewModeEnum.EditMode : Return If(ServiceType_DelegateType3 = "", False, True)
                         ' Outside edit mode the field shows even when its value is empty. Only
@@ -75,9 +75,9 @@ Partial Public Class RemissionViewModel
     Public ReadOnly Property ServiceType_DelegateType4_Visible() As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("ServiceType_DelegateType4")
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
                         ' In edit mode the field shows only when a delegate type is set. VB's
                         ' string = treats Nothing as equal to "", so when
@@ -118,9 +118,9 @@ Partial Public Class RemissionViewModel
     Public ReadOnly Property ServiceType_ShowInCatalog_Visible() As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("ServiceType_ShowInCatalog")
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
                         ' There is no edit-mode rule here. A Boolean always has a value, so unlike
                         ' the text and number details it is never hidden for being empty, and only
@@ -159,9 +159,9 @@ Partial Public Class RemissionViewModel
     Public ReadOnly Property ServiceType_NoteOfInterestArea_Visible() As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("ServiceType_NoteOfInterestArea")
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
                         ' For a Guid? the emptiness test is HasValue rather than a comparison with
                         ' "". Nothing, including the result of a missing lookup, hides the field
@@ -199,9 +199,9 @@ Partial Public Class RemissionViewModel
     Public ReadOnly Property ServiceType_RequestAdditionalContactsIfAdult_Visible() As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("ServiceType_RequestAdditionalContactsIfAdult")
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
                         Case Else : Return True
                     End Select
@@ -265,9 +265,9 @@ Partial Public Class RemissionViewModel
     Public ReadOnly Property ServiceType_MultiActivityDiscountType_Visible() As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("ServiceType_MultiActivityDiscountType")
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
                         ' Only Nothing or "" hides this field in edit mode. The code "N" (None)
                         ' still counts as a set value, so a type with no discount still shows its
@@ -287,9 +287,9 @@ Partial Public Class RemissionViewModel
     Public ReadOnly Property ServiceType_MultiActivityDiscountType_None_Visible() As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("ServiceType_MultiActivityDiscountType_None")
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Return True
                 Case Else : Return False
             End Select
@@ -298,9 +298,9 @@ Partial Public Class RemissionViewModel
     Public ReadOnly Property ServiceType_MultiActivityDiscountType_Percentage_Visible() As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("ServiceType_MultiActivityDiscountType_Percentage")
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Return True
                 Case Else : Return False
             End Select
@@ -309,9 +309,9 @@ Partial Public Class RemissionViewModel
     Public ReadOnly Property ServiceType_MultiActivityDiscountType_Value_Visible() As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("ServiceType_MultiActivityDiscountType_Value")
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Return True
                 Case Else : Return False
             End Select
@@ -361,9 +361,9 @@ Partial Public Class RemissionViewModel
     Public ReadOnly Property ServiceType_MultiActivityDiscountValue_Visible() As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("ServiceType_MultiActivityDiscountValue")
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
                         ' A discount value of exactly 0 counts as unset and hides the field in
                         ' edit mode. Any other value, including a negative one, shows it.
@@ -413,9 +413,9 @@ Partial Public Class RemissionViewModel
     Public ReadOnly Property ServiceType_MultiActivityAdultDiscount_Visible() As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("ServiceType_MultiActivityAdultDiscount")
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
                         ' An adult discount of exactly 0 counts as unset and hides the field in
                         ' edit mode, as for the discount value.
@@ -452,9 +452,9 @@ Partial Public Class RemissionViewModel
     Public ReadOnly Property ServiceType_MultiActivityDiscountMaxNo_Visible() As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("ServiceType_MultiActivityDiscountMaxNo")
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
                         ' A maximum number of 0 is treated as unset and hidden in edit mode.
                         ' Outside edit mode a 0 is still shown.
@@ -491,9 +491,9 @@ Partial Public Class RemissionViewModel
     Public ReadOnly Property ServiceType_SendWithdrawalEmail_Visible() As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("ServiceType_SendWithdrawalEmail")
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
                         ' The e-mail flags follow the Boolean rule: without a user rule they show
                         ' in every view mode, whether the flag is on or off.
@@ -529,9 +529,9 @@ Partial Public Class RemissionViewModel
     Public ReadOnly Property ServiceType_SendTransferEmail_Visible() As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("ServiceType_SendTransferEmail")
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
                         Case Else : Return True
                     End Select
@@ -565,9 +565,9 @@ Partial Public Class RemissionViewModel
     Public ReadOnly Property ServiceType_SendNextLessonEmail_Visible() As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("ServiceType_SendNextLessonEmail")
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
                         Case Else : Return True
                     End Select
@@ -601,9 +601,9 @@ Partial Public Class RemissionViewModel
     Public ReadOnly Property ServiceType_SendWithdrawalAndTransferToTeacherEmail_Visible() As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("ServiceType_SendWithdrawalAndTransferToTeacherEmail")
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
                         Case Else : Return True
                     End Select
@@ -637,9 +637,9 @@ Partial Public Class RemissionViewModel
     Public ReadOnly Property ServiceType_SendResourceAssignedEmail_Visible() As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("ServiceType_SendResourceAssignedEmail")
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
                         Case Else : Return True
                     End Select
@@ -673,9 +673,9 @@ Partial Public Class RemissionViewModel
     Public ReadOnly Property ServiceType_ResourceServiceType_Visible() As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("ServiceType_ResourceServiceType")
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
                         ' This is the same HasValue test as for the note of interest area, so an
                         ' unlinked resource service type is hidden in edit mode.
@@ -712,9 +712,9 @@ Partial Public Class RemissionViewModel
     Public ReadOnly Property ServiceType_AssignmentInfo_Visible() As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("ServiceType_AssignmentInfo")
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
                         ' For the 4000-character text blocks, Nothing and "" both hide the field
                         ' in edit mode. Whitespace-only text counts as set and shows it.
@@ -751,9 +751,9 @@ Partial Public Class RemissionViewModel
     Public ReadOnly Property ServiceType_ApplicationText_Visible() As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("ServiceType_ApplicationText")
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
                         Case TortenixCoreEnums.ViewModeEnum.EditMode : Return If(ServiceType_ApplicationText = "", False, True)
                         Case Else : Return True
@@ -788,9 +788,9 @@ Partial Public Class RemissionViewModel
     Public ReadOnly Property ServiceType_AcceptedText_Visible() As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("ServiceType_AcceptedText")
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
-                Case Tortenix.XPerios.Client.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
                         Case TortenixCoreEnums.ViewModeEnum.EditMode : Return If(ServiceType_AcceptedText = "", False, True)
                         Case Else : Return True

@@ -66,7 +66,7 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
         MyBase.New()
         ' In design mode the parent link, the Attached flag and the list registration are all
         ' skipped, so ParentCollection stays Nothing for design-mode rows.
-        If Core.ViewModels.Bootstrapper.IsDesignMode = False Then
+        If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode = False Then
             MyBase.ParentListCollection = ParentCollection
             Me.Attached = Attach
             ' The row joins VmList before InitialiseViewModel and DefineMenuToolBar run, so
@@ -109,7 +109,7 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
         Get
             ' Design mode shows a fixed placeholder so the designer has text to lay out. With
             ' no model the value is Nothing.
-            ActivityPlanDsc = If(Core.ViewModels.Bootstrapper.IsDesignMode = True, "(ActivityPlanDsc Value)", If(ItemModel Is Nothing, Nothing, ItemModel.ActivityPlanDsc))
+            ActivityPlanDsc = If(Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode = True, "(ActivityPlanDsc Value)", If(ItemModel Is Nothing, Nothing, ItemModel.ActivityPlanDsc))
         End Get
         Set(value As String)
             ' A Nothing value is ignored, so this setter can never write Nothing into a string
@@ -176,7 +176,7 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
     Public Property AttendedSessionsCount() As Integer?
         Get
             ' The nullable count is passed through unchanged, and with no model it is Nothing.
-            AttendedSessionsCount = If(Core.ViewModels.Bootstrapper.IsDesignMode = True, 1, If(ItemModel Is Nothing, Nothing, If(ItemModel.AttendedSessionsCount.HasValue, ItemModel.AttendedSessionsCount, Nothing)))
+            AttendedSessionsCount = If(Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode = True, 1, If(ItemModel Is Nothing, Nothing, If(ItemModel.AttendedSessionsCount.HasValue, ItemModel.AttendedSessionsCount, Nothing)))
         End Get
         Set(value As Integer?)
             ' Unlike the string setters, this setter accepts Nothing, and Nothing clears the
@@ -249,7 +249,7 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
     <VSEditor("", "EndAssessmentCode", MaxLength:=10)> _
     Public Property EndAssessmentCode() As String
         Get
-            EndAssessmentCode = If(Core.ViewModels.Bootstrapper.IsDesignMode = True, "(EndAssessmentCode Value)", If(ItemModel Is Nothing, Nothing, ItemModel.EndAssessmentCode))
+            EndAssessmentCode = If(Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode = True, "(EndAssessmentCode Value)", If(ItemModel Is Nothing, Nothing, ItemModel.EndAssessmentCode))
         End Get
         Set(value As String)
             ' As with ActivityPlanDsc, a Nothing value is ignored.
@@ -312,7 +312,7 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
     <VSEditor("", "EndAssessmentCodeDate")> _
     Public Property EndAssessmentCodeDate() As Date?
         Get
-            EndAssessmentCodeDate = If(Core.ViewModels.Bootstrapper.IsDesignMode = True, CDate("01-Jan-2000"), If(ItemModel Is Nothing, Nothing, If(ItemModel.EndAssessmentCodeDate.HasValue, ItemModel.EndAssessmentCodeDate, Nothing)))
+            EndAssessmentCodeDate = If(Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode = True, CDate("01-Jan-2000"), If(ItemModel Is Nothing, Nothing, If(ItemModel.EndAssessmentCodeDate.HasValue, ItemModel.EndAssessmentCodeDate, Nothing)))
         End Get
         Set(value As Date?)
             ' Nothing is accepted here and clears the date.
@@ -377,7 +377,7 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
     <VSEditor("", "FirstName", MaxLength:=30)> _
     Public Property FirstName() As String
         Get
-            FirstName = If(Core.ViewModels.Bootstrapper.IsDesignMode = True, "(FirstName Value)", If(ItemModel Is Nothing, Nothing, ItemModel.FirstName))
+            FirstName = If(Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode = True, "(FirstName Value)", If(ItemModel Is Nothing, Nothing, ItemModel.FirstName))
         End Get
         Set(value As String)
             ' A Nothing value is ignored. Unlike the assessment codes, this setter raises no
@@ -425,7 +425,7 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
     <VSEditor("", "LastName", MaxLength:=30)> _
     Public Property LastName() As String
         Get
-            LastName = If(Core.ViewModels.Bootstrapper.IsDesignMode = True, "(LastName Value)", If(ItemModel Is Nothing, Nothing, ItemModel.LastName))
+            LastName = If(Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode = True, "(LastName Value)", If(ItemModel Is Nothing, Nothing, ItemModel.LastName))
         End Get
         Set(value As String)
             If value IsNot Nothing AndAlso ItemModel IsNot Nothing Then
@@ -471,7 +471,7 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
     <VSEditor("tblReportPupil", "ReportAuthorisedBy")> _
     Public Property ReportAuthorisedBy() As Guid?
         Get
-            ReportAuthorisedBy = If(Core.ViewModels.Bootstrapper.IsDesignMode = True, Guid.Parse("00000000-0000-0000-0000-000000000000"), If(ItemModel Is Nothing, Nothing, If(ItemModel.ReportAuthorisedBy.HasValue, ItemModel.ReportAuthorisedBy, Nothing)))
+            ReportAuthorisedBy = If(Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode = True, Guid.Parse("00000000-0000-0000-0000-000000000000"), If(ItemModel Is Nothing, Nothing, If(ItemModel.ReportAuthorisedBy.HasValue, ItemModel.ReportAuthorisedBy, Nothing)))
         End Get
         Set(value As Guid?)
             ' Nothing is accepted here and clears the value.
@@ -533,7 +533,7 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
     <VSEditor("tblReportPupil", "ReportManagerComment", MaxLength:=4000)> _
     Public Property ReportManagerComment() As String
         Get
-            ReportManagerComment = If(Core.ViewModels.Bootstrapper.IsDesignMode = True, "(ReportManagerComment Value)", If(ItemModel Is Nothing, Nothing, ItemModel.ReportManagerComment))
+            ReportManagerComment = If(Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode = True, "(ReportManagerComment Value)", If(ItemModel Is Nothing, Nothing, ItemModel.ReportManagerComment))
         End Get
         Set(value As String)
             ' A Nothing value is ignored, so the comment can be emptied only by assigning "".
@@ -581,7 +581,7 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
     <VSEditor("tblReportPupil", "ReportPupil")> _
     Public Property ReportPupil() As Guid
         Get
-            ReportPupil = If(Core.ViewModels.Bootstrapper.IsDesignMode = True, Guid.Parse("00000000-0000-0000-0000-000000000000"), If(ItemModel Is Nothing, Nothing, ItemModel.ReportPupil))
+            ReportPupil = If(Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode = True, Guid.Parse("00000000-0000-0000-0000-000000000000"), If(ItemModel Is Nothing, Nothing, ItemModel.ReportPupil))
         End Get
         Set(value As Guid)
             If ItemModel IsNot Nothing Then
@@ -629,7 +629,7 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
     <VSEditor("tblReportPupil", "ReportStatus", MaxLength:=1)> _
     Public Property ReportStatus() As String
         Get
-            ReportStatus = If(Core.ViewModels.Bootstrapper.IsDesignMode = True, "(ReportStatus Value)", If(ItemModel Is Nothing, Nothing, ItemModel.ReportStatus))
+            ReportStatus = If(Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode = True, "(ReportStatus Value)", If(ItemModel Is Nothing, Nothing, ItemModel.ReportStatus))
         End Get
         Set(value As String)
             ' A Nothing value is ignored. This setter itself checks no length.
@@ -677,7 +677,7 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
     <VSEditor("tblReportPupil", "ReportTeacherComment", MaxLength:=4000)> _
     Public Property ReportTeacherComment() As String
         Get
-            ReportTeacherComment = If(Core.ViewModels.Bootstrapper.IsDesignMode = True, "(ReportTeacherComment Value)", If(ItemModel Is Nothing, Nothing, ItemModel.ReportTeacherComment))
+            ReportTeacherComment = If(Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode = True, "(ReportTeacherComment Value)", If(ItemModel Is Nothing, Nothing, ItemModel.ReportTeacherComment))
         End Get
         Set(value As String)
             If value IsNot Nothing AndAlso ItemModel IsNot Nothing Then
@@ -726,7 +726,7 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
         Get
             ' SourceType is a plain Integer, so the Nothing returned when there is no model
             ' reads as 0. With no model, the field is therefore hidden in read-only mode.
-            SourceType = If(Core.ViewModels.Bootstrapper.IsDesignMode = True, 1, If(ItemModel Is Nothing, Nothing, ItemModel.SourceType))
+            SourceType = If(Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode = True, 1, If(ItemModel Is Nothing, Nothing, ItemModel.SourceType))
         End Get
         Set(value As Integer)
             ' Nothing is not filtered here. For an Integer it arrives as 0, which the
@@ -776,7 +776,7 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
     <VSEditor("", "StartAssessmentCode", MaxLength:=10)> _
     Public Property StartAssessmentCode() As String
         Get
-            StartAssessmentCode = If(Core.ViewModels.Bootstrapper.IsDesignMode = True, "(StartAssessmentCode Value)", If(ItemModel Is Nothing, Nothing, ItemModel.StartAssessmentCode))
+            StartAssessmentCode = If(Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode = True, "(StartAssessmentCode Value)", If(ItemModel Is Nothing, Nothing, ItemModel.StartAssessmentCode))
         End Get
         Set(value As String)
             If value IsNot Nothing AndAlso ItemModel IsNot Nothing Then
@@ -835,7 +835,7 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
     <VSEditor("", "StartAssessmentCodeDate")> _
     Public Property StartAssessmentCodeDate() As Date?
         Get
-            StartAssessmentCodeDate = If(Core.ViewModels.Bootstrapper.IsDesignMode = True, CDate("01-Jan-2000"), If(ItemModel Is Nothing, Nothing, If(ItemModel.StartAssessmentCodeDate.HasValue, ItemModel.StartAssessmentCodeDate, Nothing)))
+            StartAssessmentCodeDate = If(Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode = True, CDate("01-Jan-2000"), If(ItemModel Is Nothing, Nothing, If(ItemModel.StartAssessmentCodeDate.HasValue, ItemModel.StartAssessmentCodeDate, Nothing)))
         End Get
         Set(value As Date?)
             If ItemModel IsNot Nothing Then
@@ -897,7 +897,7 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
     <VSEditor("", "TeacherFirstName", MaxLength:=30)> _
     Public Property TeacherFirstName() As String
         Get
-            TeacherFirstName = If(Core.ViewModels.Bootstrapper.IsDesignMode = True, "(TeacherFirstName Value)", If(ItemModel Is Nothing, Nothing, ItemModel.TeacherFirstName))
+            TeacherFirstName = If(Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode = True, "(TeacherFirstName Value)", If(ItemModel Is Nothing, Nothing, ItemModel.TeacherFirstName))
         End Get
         Set(value As String)
             If value IsNot Nothing AndAlso ItemModel IsNot Nothing Then
@@ -943,7 +943,7 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
     <VSEditor("", "TeacherLastName", MaxLength:=30)> _
     Public Property TeacherLastName() As String
         Get
-            TeacherLastName = If(Core.ViewModels.Bootstrapper.IsDesignMode = True, "(TeacherLastName Value)", If(ItemModel Is Nothing, Nothing, ItemModel.TeacherLastName))
+            TeacherLastName = If(Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode = True, "(TeacherLastName Value)", If(ItemModel Is Nothing, Nothing, ItemModel.TeacherLastName))
         End Get
         Set(value As String)
             If value IsNot Nothing AndAlso ItemModel IsNot Nothing Then
@@ -989,7 +989,7 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
     <VSEditor("", "TotalSessionsCount")> _
     Public Property TotalSessionsCount() As Integer?
         Get
-            TotalSessionsCount = If(Core.ViewModels.Bootstrapper.IsDesignMode = True, 1, If(ItemModel Is Nothing, Nothing, If(ItemModel.TotalSessionsCount.HasValue, ItemModel.TotalSessionsCount, Nothing)))
+            TotalSessionsCount = If(Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode = True, 1, If(ItemModel Is Nothing, Nothing, If(ItemModel.TotalSessionsCount.HasValue, ItemModel.TotalSessionsCount, Nothing)))
         End Get
         Set(value As Integer?)
             ' Nothing is accepted and clears the count. No range is checked here.
@@ -1053,7 +1053,7 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
     <VSEditor("tblContact", "VenueName", MaxLength:=100)> _
     Public Property VenueName() As String
         Get
-            VenueName = If(Core.ViewModels.Bootstrapper.IsDesignMode = True, "(ContactName Value)", If(ItemModel Is Nothing, Nothing, ItemModel.VenueName))
+            VenueName = If(Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode = True, "(ContactName Value)", If(ItemModel Is Nothing, Nothing, ItemModel.VenueName))
         End Get
         Set(value As String)
             ' A Nothing value is ignored, and "" is needed to clear the venue.

@@ -82,7 +82,7 @@ Public Class ReportPupilLevel_SelectReportTechniqueInfoByVenueViewModelCollectio
         End If
         ' This runs on failure too, so the current record moves to the first of whatever items
         ' remain.
-        Me.RefreshCollectionList(Tortenix.Core.DataEnums.SetCurrentRecordEnum.First)
+        Me.RefreshCollectionList(Tortenix.Xperios.Core.DataEnums.SetCurrentRecordEnum.First)
     End Function
 
 End Class

@@ -32,7 +32,7 @@ Partial Public Class ReportPupilViewModel
                 ' Otherwise the translation for key "LastObservation" is used, with "Last
                 ' Observation" as the fallback text. Changing the key changes which translation is
                 ' looked up, even if the fallback stays the same.
-                ReportTeacherID_LastObservation_Label = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("LastObservation", "Last Observation")
+                ReportTeacherID_LastObservation_Label = XperiosLanguage.GetLanguageString("LastObservation", "Last Observation")
             End If
 
         End Get
@@ -104,7 +104,7 @@ Partial Public Class ReportPupilViewModel
             If UserGetLabelDsc("ReportTeacherID_NINumber", ReportTeacherID_NINumber_Label) = False Then
                 ' The key and the fallback are both "NINumber", so an untranslated label shows
                 ' that text unchanged.
-                ReportTeacherID_NINumber_Label = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("NINumber", "NINumber")
+                ReportTeacherID_NINumber_Label = XperiosLanguage.GetLanguageString("NINumber", "NINumber")
             End If
 
         End Get
@@ -168,7 +168,7 @@ Partial Public Class ReportPupilViewModel
         Get
             ReportTeacherID_JobRole_Label = ""
             If UserGetLabelDsc("ReportTeacherID_JobRole", ReportTeacherID_JobRole_Label) = False Then
-                ReportTeacherID_JobRole_Label = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("JobRole", "Job Role")
+                ReportTeacherID_JobRole_Label = XperiosLanguage.GetLanguageString("JobRole", "Job Role")
             End If
 
         End Get
@@ -255,7 +255,7 @@ Partial Public Class ReportPupilViewModel
         Get
             ReportTeacherID_LastObservation1_Label = ""
             If UserGetLabelDsc("ReportTeacherID_LastObservation1", ReportTeacherID_LastObservation1_Label) = False Then
-                ReportTeacherID_LastObservation1_Label = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("LastObservation1", "Last Observation 1")
+                ReportTeacherID_LastObservation1_Label = XperiosLanguage.GetLanguageString("LastObservation1", "Last Observation 1")
             End If
 
         End Get
@@ -314,7 +314,7 @@ Partial Public Class ReportPupilViewModel
         Get
             ReportTeacherID_SafeguardingNotes_Label = ""
             If UserGetLabelDsc("ReportTeacherID_SafeguardingNotes", ReportTeacherID_SafeguardingNotes_Label) = False Then
-                ReportTeacherID_SafeguardingNotes_Label = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("SafeguardingNotes", "Safeguarding Notes")
+                ReportTeacherID_SafeguardingNotes_Label = XperiosLanguage.GetLanguageString("SafeguardingNotes", "Safeguarding Notes")
             End If
 
         End Get
@@ -372,7 +372,7 @@ Partial Public Class ReportPupilViewModel
         Get
             ReportTeacherID_ObservationNotes_Label = ""
             If UserGetLabelDsc("ReportTeacherID_ObservationNotes", ReportTeacherID_ObservationNotes_Label) = False Then
-                ReportTeacherID_ObservationNotes_Label = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ObservationNotes", "Observation Notes")
+                ReportTeacherID_ObservationNotes_Label = XperiosLanguage.GetLanguageString("ObservationNotes", "Observation Notes")
             End If
 
         End Get
@@ -452,7 +452,7 @@ Partial Public Class ReportPupilViewModel
             If UserGetLabelDsc("ReportTeacherID_PLIExpires", ReportTeacherID_PLIExpires_Label) = False Then
                 ' The key and the fallback are both "PLIExpires", so with no translation and no
                 ' override the label shows that text unchanged.
-                ReportTeacherID_PLIExpires_Label = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("PLIExpires", "PLIExpires")
+                ReportTeacherID_PLIExpires_Label = XperiosLanguage.GetLanguageString("PLIExpires", "PLIExpires")
             End If
 
         End Get
@@ -510,7 +510,7 @@ Partial Public Class ReportPupilViewModel
             If UserGetLabelDsc("ReportTeacherID_PLINotes", ReportTeacherID_PLINotes_Label) = False Then
                 ' The key and the fallback are both "PLINotes", so an untranslated label shows
                 ' that text unchanged.
-                ReportTeacherID_PLINotes_Label = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("PLINotes", "PLINotes")
+                ReportTeacherID_PLINotes_Label = XperiosLanguage.GetLanguageString("PLINotes", "PLINotes")
             End If
 
         End Get
@@ -568,7 +568,7 @@ Partial Public Class ReportPupilViewModel
         Get
             ReportTeacherID_EmergencyContactName_Label = ""
             If UserGetLabelDsc("ReportTeacherID_EmergencyContactName", ReportTeacherID_EmergencyContactName_Label) = False Then
-                ReportTeacherID_EmergencyContactName_Label = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("EmergencyContactName", "Emergency Contact Name")
+                ReportTeacherID_EmergencyContactName_Label = XperiosLanguage.GetLanguageString("EmergencyContactName", "Emergency Contact Name")
             End If
 
         End Get
@@ -625,7 +625,7 @@ Partial Public Class ReportPupilViewModel
         Get
             ReportTeacherID_EmergencyContactTelNo_Label = ""
             If UserGetLabelDsc("ReportTeacherID_EmergencyContactTelNo", ReportTeacherID_EmergencyContactTelNo_Label) = False Then
-                ReportTeacherID_EmergencyContactTelNo_Label = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("EmergencyContactTelNo", "Emergency Contact Tel No")
+                ReportTeacherID_EmergencyContactTelNo_Label = XperiosLanguage.GetLanguageString("EmergencyContactTelNo", "Emergency Contact Tel No")
             End If
 
         End Get
@@ -682,7 +682,7 @@ Partial Public Class ReportPupilViewModel
         Get
             ReportTeacherID_EmergencyContactEmail_Label = ""
             If UserGetLabelDsc("ReportTeacherID_EmergencyContactEmail", ReportTeacherID_EmergencyContactEmail_Label) = False Then
-                ReportTeacherID_EmergencyContactEmail_Label = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("EmergencyContactEmail", "Emergency Contact Email")
+                ReportTeacherID_EmergencyContactEmail_Label = XperiosLanguage.GetLanguageString("EmergencyContactEmail", "Emergency Contact Email")
             End If
 
         End Get
@@ -728,7 +728,7 @@ Partial Public Class ReportPupilViewModel
         Get
             ReportTeacherID_Archive_Label = ""
             If UserGetLabelDsc("ReportTeacherID_Archive", ReportTeacherID_Archive_Label) = False Then
-                ReportTeacherID_Archive_Label = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("Archive", "Archive")
+                ReportTeacherID_Archive_Label = XperiosLanguage.GetLanguageString("Archive", "Archive")
             End If
 
         End Get
@@ -791,7 +791,7 @@ Partial Public Class ReportPupilViewModel
         Get
             ReportTeacherID_Title_Label = ""
             If UserGetLabelDsc("ReportTeacherID_Title", ReportTeacherID_Title_Label) = False Then
-                ReportTeacherID_Title_Label = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("Title", "Title")
+                ReportTeacherID_Title_Label = XperiosLanguage.GetLanguageString("Title", "Title")
             End If
 
         End Get
@@ -849,7 +849,7 @@ Partial Public Class ReportPupilViewModel
         Get
             ReportTeacherID_FirstName_Label = ""
             If UserGetLabelDsc("ReportTeacherID_FirstName", ReportTeacherID_FirstName_Label) = False Then
-                ReportTeacherID_FirstName_Label = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("FirstName", "First Name")
+                ReportTeacherID_FirstName_Label = XperiosLanguage.GetLanguageString("FirstName", "First Name")
             End If
 
         End Get
@@ -906,7 +906,7 @@ Partial Public Class ReportPupilViewModel
         Get
             ReportTeacherID_LastName_Label = ""
             If UserGetLabelDsc("ReportTeacherID_LastName", ReportTeacherID_LastName_Label) = False Then
-                ReportTeacherID_LastName_Label = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("LastName", "Last Name")
+                ReportTeacherID_LastName_Label = XperiosLanguage.GetLanguageString("LastName", "Last Name")
             End If
 
         End Get
@@ -963,7 +963,7 @@ Partial Public Class ReportPupilViewModel
         Get
             ReportTeacherID_Email_Label = ""
             If UserGetLabelDsc("ReportTeacherID_Email", ReportTeacherID_Email_Label) = False Then
-                ReportTeacherID_Email_Label = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("Email", "Email")
+                ReportTeacherID_Email_Label = XperiosLanguage.GetLanguageString("Email", "Email")
             End If
 
         End Get
@@ -1018,7 +1018,7 @@ Partial Public Class ReportPupilViewModel
         Get
             ReportTeacherID_WorkEmail_Label = ""
             If UserGetLabelDsc("ReportTeacherID_WorkEmail", ReportTeacherID_WorkEmail_Label) = False Then
-                ReportTeacherID_WorkEmail_Label = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("WorkEmail", "Work Email")
+                ReportTeacherID_WorkEmail_Label = XperiosLanguage.GetLanguageString("WorkEmail", "Work Email")
             End If
 
         End Get
@@ -1074,7 +1074,7 @@ Partial Public Class ReportPupilViewModel
         Get
             ReportTeacherID_Mobile1_Label = ""
             If UserGetLabelDsc("ReportTeacherID_Mobile1", ReportTeacherID_Mobile1_Label) = False Then
-                ReportTeacherID_Mobile1_Label = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("Mobile1", "Mobile 1")
+                ReportTeacherID_Mobile1_Label = XperiosLanguage.GetLanguageString("Mobile1", "Mobile 1")
             End If
 
         End Get
@@ -1130,7 +1130,7 @@ Partial Public Class ReportPupilViewModel
         Get
             ReportTeacherID_AddressLine1_Label = ""
             If UserGetLabelDsc("ReportTeacherID_AddressLine1", ReportTeacherID_AddressLine1_Label) = False Then
-                ReportTeacherID_AddressLine1_Label = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("AddressLine1", "Address Line 1")
+                ReportTeacherID_AddressLine1_Label = XperiosLanguage.GetLanguageString("AddressLine1", "Address Line 1")
             End If
 
         End Get
@@ -1188,7 +1188,7 @@ Partial Public Class ReportPupilViewModel
         Get
             ReportTeacherID_AddressLine2_Label = ""
             If UserGetLabelDsc("ReportTeacherID_AddressLine2", ReportTeacherID_AddressLine2_Label) = False Then
-                ReportTeacherID_AddressLine2_Label = Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("AddressLine2", "Address Line 2")
+                ReportTeacherID_AddressLine2_Label = XperiosLanguage.GetLanguageString("AddressLine2", "Address Line 2")
             End If
 
         End Get

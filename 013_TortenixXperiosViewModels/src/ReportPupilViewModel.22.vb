@@ -28,7 +28,7 @@ Partial Public Class ReportPupilViewModel
                     ' Only LookupView hides empty values. In every other view mode, an unspecified
                     ' visibility shows the field even when it has no value.
                     Select Case ViewMode
-                        Case Core.Module.TortenixCoreEnums.EnumViewMode.LookupView
+                        Case TortenixCoreEnums.EnumViewMode.LookupView
                             ' This reads the TransferedTo property, so in design mode the
                             ' design-time value is what gets checked.
                             If TuitionApplicant_TransferedTo Is Nothing Then
@@ -86,7 +86,7 @@ Partial Public Class ReportPupilViewModel
                     Return True
                 Case Is = TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.Module.TortenixCoreEnums.EnumViewMode.LookupView
+                        Case TortenixCoreEnums.EnumViewMode.LookupView
                             If TuitionApplicant_TransferedFrom Is Nothing Then
                                 Return False
                             End If
@@ -131,7 +131,7 @@ Partial Public Class ReportPupilViewModel
                     Return True
                 Case Is = TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.Module.TortenixCoreEnums.EnumViewMode.LookupView
+                        Case TortenixCoreEnums.EnumViewMode.LookupView
                             If TuitionApplicant_AcademicYear Is Nothing Then
                                 Return False
                             End If
@@ -204,7 +204,7 @@ Partial Public Class ReportPupilViewModel
                     Return True
                 Case Is = TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.Module.TortenixCoreEnums.EnumViewMode.LookupView
+                        Case TortenixCoreEnums.EnumViewMode.LookupView
                             ' The raw date is tested here, not the formatted text. A set date
                             ' still shows in LookupView even if a user formatter returns an empty
                             ' string.
@@ -254,7 +254,7 @@ Partial Public Class ReportPupilViewModel
                     Return True
                 Case Is = TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.Module.TortenixCoreEnums.EnumViewMode.LookupView
+                        Case TortenixCoreEnums.EnumViewMode.LookupView
                             If TuitionApplicant_ProgressedTo Is Nothing Then
                                 Return False
                             End If
@@ -298,7 +298,7 @@ Partial Public Class ReportPupilViewModel
                     Return True
                 Case Is = TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.Module.TortenixCoreEnums.EnumViewMode.LookupView
+                        Case TortenixCoreEnums.EnumViewMode.LookupView
                             If TuitionApplicant_ProgressedFrom Is Nothing Then
                                 Return False
                             End If
@@ -359,7 +359,7 @@ Partial Public Class ReportPupilViewModel
                     Return True
                 Case Is = TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.Module.TortenixCoreEnums.EnumViewMode.LookupView
+                        Case TortenixCoreEnums.EnumViewMode.LookupView
                             If TuitionApplicant_ProgressedNotification Is Nothing Then
                                 Return False
                             End If
@@ -405,7 +405,7 @@ Partial Public Class ReportPupilViewModel
                     Return True
                 Case Is = TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.Module.TortenixCoreEnums.EnumViewMode.LookupView
+                        Case TortenixCoreEnums.EnumViewMode.LookupView
                             ' A Nothing invoice line hides the field only in LookupView. In other
                             ' modes the label still shows with an empty value.
                             If TuitionApplicant_Term1InvoiceLineID Is Nothing Then
@@ -447,7 +447,7 @@ Partial Public Class ReportPupilViewModel
                     Return True
                 Case Is = TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.Module.TortenixCoreEnums.EnumViewMode.LookupView
+                        Case TortenixCoreEnums.EnumViewMode.LookupView
                             If TuitionApplicant_Term2InvoiceLineID Is Nothing Then
                                 Return False
                             End If
@@ -487,7 +487,7 @@ Partial Public Class ReportPupilViewModel
                     Return True
                 Case Is = TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.Module.TortenixCoreEnums.EnumViewMode.LookupView
+                        Case TortenixCoreEnums.EnumViewMode.LookupView
                             If TuitionApplicant_Term3InvoiceLineID Is Nothing Then
                                 Return False
                             End If
@@ -527,7 +527,7 @@ Partial Public Class ReportPupilViewModel
                     Return True
                 Case Is = TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.Module.TortenixCoreEnums.EnumViewMode.LookupView
+                        Case TortenixCoreEnums.EnumViewMode.LookupView
                             If TuitionApplicant_Term4InvoiceLineID Is Nothing Then
                                 Return False
                             End If
@@ -573,7 +573,7 @@ Partial Public Class ReportPupilViewModel
                     Return True
                 Case Is = TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.Module.TortenixCoreEnums.EnumViewMode.LookupView
+                        Case TortenixCoreEnums.EnumViewMode.LookupView
                             If TuitionApplicant_Term5InvoiceLineID Is Nothing Then
                                 Return False
                             End If
@@ -613,7 +613,7 @@ Partial Public Class ReportPupilViewModel
                     Return True
                 Case Is = TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.Module.TortenixCoreEnums.EnumViewMode.LookupView
+                        Case TortenixCoreEnums.EnumViewMode.LookupView
                             If TuitionApplicant_Term6InvoiceLineID Is Nothing Then
                                 Return False
                             End If
@@ -659,7 +659,7 @@ Partial Public Class ReportPupilViewModel
                     Return True
                 Case Is = TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.Module.TortenixCoreEnums.EnumViewMode.LookupView
+                        Case TortenixCoreEnums.EnumViewMode.LookupView
                             ' When TuitionApplicant_TuitionApplicantLK is Nothing this property is
                             ' Nothing, and in Visual Basic comparing Nothing with "" using = gives
                             ' True. So in LookupView the field is hidden both when there is no
@@ -706,7 +706,7 @@ Partial Public Class ReportPupilViewModel
                     Return True
                 Case Is = TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.Module.TortenixCoreEnums.EnumViewMode.LookupView
+                        Case TortenixCoreEnums.EnumViewMode.LookupView
                             If TuitionApplicant_Gender Is Nothing Then
                                 Return False
                             End If
@@ -749,7 +749,7 @@ Partial Public Class ReportPupilViewModel
                     Return True
                 Case Is = TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.Module.TortenixCoreEnums.EnumViewMode.LookupView
+                        Case TortenixCoreEnums.EnumViewMode.LookupView
                             ' As with PupilSchoolClass, = "" is also True for Nothing, so a
                             ' missing applicant and a blank school year both hide the field in
                             ' LookupView.
@@ -812,7 +812,7 @@ Partial Public Class ReportPupilViewModel
                     Return True
                 Case Is = TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.Module.TortenixCoreEnums.EnumViewMode.LookupView
+                        Case TortenixCoreEnums.EnumViewMode.LookupView
                             ' Tests the raw date, so a user formatter that blanks the text does
                             ' not hide the field.
                             If TuitionApplicant_PupilDOB Is Nothing Then

@@ -82,7 +82,7 @@ Public Class ReportPupil_SelectByTuitionApplicantViewModelCollection
         End If
         ' Runs even when the reply failed, so the display is refreshed and moved to the first
         ' record while the earlier items stay in place.
-        RefreshCollectionList(Tortenix.Core.DataEnums.SetCurrentRecordEnum.First)
+        RefreshCollectionList(Tortenix.Xperios.Core.DataEnums.SetCurrentRecordEnum.First)
     End Function
 
 End Class

@@ -335,7 +335,7 @@ Partial Public Class ReportTechniqueLevelViewModel
 
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Xperios.ViewModels.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             ' In VB a Nothing string compares equal to "". A level with no
                             ' description is therefore hidden in View mode, while other modes
                             ' always show the field.
@@ -380,7 +380,7 @@ Partial Public Class ReportTechniqueLevelViewModel
 
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Xperios.ViewModels.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             ' For Int32, Nothing means 0. A position of 0 is hidden in View
                             ' mode.
                             If Me.ReportLevel_Position = Nothing Then Return False
@@ -424,7 +424,7 @@ Partial Public Class ReportTechniqueLevelViewModel
 
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Xperios.ViewModels.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             ' As with Position, a numeric value of 0 counts as empty and is
                             ' hidden in View mode.
                             If Me.ReportLevel_NumericValue = Nothing Then Return False
@@ -471,7 +471,7 @@ Partial Public Class ReportTechniqueLevelViewModel
 
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Xperios.ViewModels.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             If Me.ReportLevel_ColourHex = "" Then Return False
                             Return True
 

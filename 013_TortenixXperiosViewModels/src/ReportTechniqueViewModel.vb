@@ -202,7 +202,7 @@ Partial Public Class ReportTechniqueViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.ViewModelCore.ViewModes.Header
+                        Case TortenixCoreEnums.ViewModes.Header
                             ' In Header mode an empty description hides the field. VB string
                             ' comparison treats Nothing as equal to "", so a missing description
                             ' is hidden too.
@@ -454,7 +454,7 @@ Partial Public Class ReportTechniqueViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.ViewModelCore.ViewModes.Header
+                        Case TortenixCoreEnums.ViewModes.Header
                             ' In Header mode the category description is hidden when no category
                             ' lookup is found or its text is empty.
                             If ReportTechniqueCategory_CategoryDsc = "" Then

@@ -30,7 +30,7 @@ Partial Public Class RequestConnectionViewModel
             ' used, with the English text as fallback.
             If UserGetLabelDsc(nameof(ResourceGroup_OfferForSale), retVal) Then Return retVal
 
-            Return Core.XperiosLanguage.GetLanguageString("OfferForSale", "Offer For Sale")
+            Return XperiosLanguage.GetLanguageString("OfferForSale", "Offer For Sale")
         End Get
     End Property
 
@@ -74,7 +74,7 @@ Partial Public Class RequestConnectionViewModel
             Dim retVal As String = ""
             If UserGetLabelDsc(nameof(ResourceGroup_AdditionalInformationForm), retVal) Then Return retVal
 
-            Return Core.XperiosLanguage.GetLanguageString("AdditionalInformationForm", "Additional Information Form")
+            Return XperiosLanguage.GetLanguageString("AdditionalInformationForm", "Additional Information Form")
         End Get
     End Property
 
@@ -112,7 +112,7 @@ Partial Public Class RequestConnectionViewModel
             ' visibility settings would address different field names.
             If UserGetLabelDsc("ResourceGroup_Archive", retVal) Then Return retVal
 
-            Return Core.XperiosLanguage.GetLanguageString("Archive", "Archive")
+            Return XperiosLanguage.GetLanguageString("Archive", "Archive")
         End Get
     End Property
 
@@ -155,7 +155,7 @@ Partial Public Class RequestConnectionViewModel
             Dim retVal As String = ""
             If UserGetLabelDsc(nameof(ResourceGroup_ResourceCategoryDsc), retVal) Then Return retVal
 
-            Return Core.XperiosLanguage.GetLanguageString("ResourceCategoryDsc", "Resource Category")
+            Return XperiosLanguage.GetLanguageString("ResourceCategoryDsc", "Resource Category")
         End Get
     End Property
 
@@ -202,7 +202,7 @@ Partial Public Class RequestConnectionViewModel
             Dim retVal As String = ""
             If UserGetLabelDsc(nameof(ResourceGroup_ResourceCategoryType), retVal) Then Return retVal
 
-            Return Core.XperiosLanguage.GetLanguageString("ResourceCategoryType", "Resource Category Type")
+            Return XperiosLanguage.GetLanguageString("ResourceCategoryType", "Resource Category Type")
         End Get
     End Property
 
@@ -257,7 +257,7 @@ Partial Public Class RequestConnectionViewModel
             Dim retVal As String = ""
             If UserGetLabelDsc(nameof(ResourceType_ResourceTypeDsc), retVal) Then Return retVal
 
-            Return Core.XperiosLanguage.GetLanguageString("ResourceTypeDsc", "Resource Type")
+            Return XperiosLanguage.GetLanguageString("ResourceTypeDsc", "Resource Type")
         End Get
     End Property
 
@@ -302,7 +302,7 @@ Partial Public Class RequestConnectionViewModel
             Dim retVal As String = ""
             If UserGetLabelDsc(nameof(ResourceType_ResourceGroup), retVal) Then Return retVal
 
-            Return Core.XperiosLanguage.GetLanguageString("ResourceGroup", "Resource Group")
+            Return XperiosLanguage.GetLanguageString("ResourceGroup", "Resource Group")
         End Get
     End Property
 
@@ -336,7 +336,7 @@ Partial Public Class RequestConnectionViewModel
             ' settings refer to the same field.
             If UserGetLabelDsc("ResourceType_Archive", retVal) Then Return retVal
 
-            Return Core.XperiosLanguage.GetLanguageString("Archive", "Archive")
+            Return XperiosLanguage.GetLanguageString("Archive", "Archive")
         End Get
     End Property
 
@@ -388,7 +388,7 @@ Partial Public Class RequestConnectionViewModel
             Dim retVal As String = ""
             If UserGetLabelDsc(nameof(SchoolID_ContactName), retVal) Then Return retVal
 
-            Return Core.XperiosLanguage.GetLanguageString("ContactName", "Contact Name")
+            Return XperiosLanguage.GetLanguageString("ContactName", "Contact Name")
         End Get
     End Property
 
@@ -430,7 +430,7 @@ Partial Public Class RequestConnectionViewModel
             Dim retVal As String = ""
             If UserGetLabelDsc(nameof(SchoolID_DFENumber), retVal) Then Return retVal
 
-            Return Core.XperiosLanguage.GetLanguageString("DFENumber", "DFENumber")
+            Return XperiosLanguage.GetLanguageString("DFENumber", "DFENumber")
         End Get
     End Property
 
@@ -498,7 +498,7 @@ Partial Public Class RequestConnectionViewModel
             Dim retVal As String = ""
             If UserGetLabelDsc(nameof(SchoolID_BillingMethod), retVal) Then Return retVal
 
-            Return Core.XperiosLanguage.GetLanguageString("BillingMethod", "Billing Method")
+            Return XperiosLanguage.GetLanguageString("BillingMethod", "Billing Method")
         End Get
     End Property
 
@@ -577,7 +577,7 @@ Partial Public Class RequestConnectionViewModel
             Dim retVal As String = ""
             If UserGetLabelDsc(nameof(SchoolID_Area), retVal) Then Return retVal
 
-            Return Core.XperiosLanguage.GetLanguageString("Area", "Area")
+            Return XperiosLanguage.GetLanguageString("Area", "Area")
         End Get
     End Property
 
@@ -622,7 +622,7 @@ Partial Public Class RequestConnectionViewModel
             Dim retVal As String = ""
             If UserGetLabelDsc(nameof(SchoolID_SchoolType), retVal) Then Return retVal
 
-            Return Core.XperiosLanguage.GetLanguageString("SchoolType", "School Type")
+            Return XperiosLanguage.GetLanguageString("SchoolType", "School Type")
         End Get
     End Property
 
@@ -663,7 +663,7 @@ Partial Public Class RequestConnectionViewModel
             Dim retVal As String = ""
             If UserGetLabelDsc(nameof(SchoolID_Funding), retVal) Then Return retVal
 
-            Return Core.XperiosLanguage.GetLanguageString("Funding", "Funding")
+            Return XperiosLanguage.GetLanguageString("Funding", "Funding")
         End Get
     End Property
 
@@ -705,7 +705,7 @@ Partial Public Class RequestConnectionViewModel
             Dim retVal As String = ""
             If UserGetLabelDsc(nameof(SchoolID_LocalAuthority), retVal) Then Return retVal
 
-            Return Core.XperiosLanguage.GetLanguageString("LocalAuthority", "Local Authority")
+            Return XperiosLanguage.GetLanguageString("LocalAuthority", "Local Authority")
         End Get
     End Property
 
@@ -747,7 +747,7 @@ Partial Public Class RequestConnectionViewModel
             Dim retVal As String = ""
             If UserGetLabelDsc(nameof(SchoolID_Ward), retVal) Then Return retVal
 
-            Return Core.XperiosLanguage.GetLanguageString("Ward", "Ward")
+            Return XperiosLanguage.GetLanguageString("Ward", "Ward")
         End Get
     End Property
 
@@ -788,7 +788,7 @@ Partial Public Class RequestConnectionViewModel
             Dim retVal As String = ""
             If UserGetLabelDsc(nameof(SchoolID_SchoolCategory), retVal) Then Return retVal
 
-            Return Core.XperiosLanguage.GetLanguageString("SchoolCategory", "School Category")
+            Return XperiosLanguage.GetLanguageString("SchoolCategory", "School Category")
         End Get
     End Property
 
@@ -855,7 +855,7 @@ Partial Public Class RequestConnectionViewModel
             Dim retVal As String = ""
             If UserGetLabelDsc(nameof(SchoolID_AlternativeTermBreak), retVal) Then Return retVal
 
-            Return Core.XperiosLanguage.GetLanguageString("AlternativeTermBreak", "Alternative Term Break")
+            Return XperiosLanguage.GetLanguageString("AlternativeTermBreak", "Alternative Term Break")
         End Get
     End Property
 
@@ -946,7 +946,7 @@ Partial Public Class RequestConnectionViewModel
             ' refer to the same field.
             If UserGetLabelDsc("SchoolID_Archive", retVal) Then Return retVal
 
-            Return Core.XperiosLanguage.GetLanguageString("Archive", "Archive")
+            Return XperiosLanguage.GetLanguageString("Archive", "Archive")
         End Get
     End Property
 

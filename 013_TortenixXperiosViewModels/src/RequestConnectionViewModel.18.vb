@@ -68,7 +68,7 @@ Partial Public Class RequestConnectionViewModel
             Dim v As String = ""
             ' A user-supplied label, when the lookup returns True, takes precedence over the
             ' shared language string keyed by the column name "Title".
-            If Not Me.UserGetLabelDsc("TeacherID_Title", v) Then v = Tortenix.Xperios.Models.XperiosLanguage.GetLanguageString("Title", "Title")
+            If Not Me.UserGetLabelDsc("TeacherID_Title", v) Then v = XperiosLanguage.GetLanguageString("Title", "Title")
             Return v
         End Get
     End Property
@@ -129,7 +129,7 @@ Partial Public Class RequestConnectionViewModel
             Dim v As String = ""
             ' A user label override is used first. Otherwise the language string for "FirstName"
             ' is used.
-            If Not Me.UserGetLabelDsc("TeacherID_FirstName", v) Then v = Tortenix.Xperios.Models.XperiosLanguage.GetLanguageString("FirstName", "First Name")
+            If Not Me.UserGetLabelDsc("TeacherID_FirstName", v) Then v = XperiosLanguage.GetLanguageString("FirstName", "First Name")
             Return v
         End Get
     End Property
@@ -185,7 +185,7 @@ Partial Public Class RequestConnectionViewModel
             Dim v As String = ""
             ' A user label override is used first. Otherwise the language string for "LastName" is
             ' used.
-            If Not Me.UserGetLabelDsc("TeacherID_LastName", v) Then v = Tortenix.Xperios.Models.XperiosLanguage.GetLanguageString("LastName", "Last Name")
+            If Not Me.UserGetLabelDsc("TeacherID_LastName", v) Then v = XperiosLanguage.GetLanguageString("LastName", "Last Name")
             Return v
         End Get
     End Property
@@ -241,7 +241,7 @@ Partial Public Class RequestConnectionViewModel
             Dim v As String = ""
             ' A user label override is used first. Otherwise the language string for "Email" is
             ' used.
-            If Not Me.UserGetLabelDsc("TeacherID_Email", v) Then v = Tortenix.Xperios.Models.XperiosLanguage.GetLanguageString("Email", "Email")
+            If Not Me.UserGetLabelDsc("TeacherID_Email", v) Then v = XperiosLanguage.GetLanguageString("Email", "Email")
             Return v
         End Get
     End Property
@@ -297,7 +297,7 @@ Partial Public Class RequestConnectionViewModel
             Dim v As String = ""
             ' A user label override is used first. Otherwise the language string for "WorkEmail"
             ' is used.
-            If Not Me.UserGetLabelDsc("TeacherID_WorkEmail", v) Then v = Tortenix.Xperios.Models.XperiosLanguage.GetLanguageString("WorkEmail", "Work Email")
+            If Not Me.UserGetLabelDsc("TeacherID_WorkEmail", v) Then v = XperiosLanguage.GetLanguageString("WorkEmail", "Work Email")
             Return v
         End Get
     End Property
@@ -351,7 +351,7 @@ Partial Public Class RequestConnectionViewModel
     Public ReadOnly Property TeacherID_Mobile1_Label As String
         Get
             Dim v As String = ""
-            If Not Me.UserGetLabelDsc("TeacherID_Mobile1", v) Then v = Tortenix.Xperios.Models.XperiosLanguage.GetLanguageString("Mobile1", "Mobile 1")
+            If Not Me.UserGetLabelDsc("TeacherID_Mobile1", v) Then v = XperiosLanguage.GetLanguageString("Mobile1", "Mobile 1")
             Return v
         End Get
     End Property
@@ -405,7 +405,7 @@ Partial Public Class RequestConnectionViewModel
     Public ReadOnly Property TeacherID_AddressLine1_Label As String
         Get
             Dim v As String = ""
-            If Not Me.UserGetLabelDsc("TeacherID_AddressLine1", v) Then v = Tortenix.Xperios.Models.XperiosLanguage.GetLanguageString("AddressLine1", "Address Line 1")
+            If Not Me.UserGetLabelDsc("TeacherID_AddressLine1", v) Then v = XperiosLanguage.GetLanguageString("AddressLine1", "Address Line 1")
             Return v
         End Get
     End Property
@@ -459,7 +459,7 @@ Partial Public Class RequestConnectionViewModel
     Public ReadOnly Property TeacherID_AddressLine2_Label As String
         Get
             Dim v As String = ""
-            If Not Me.UserGetLabelDsc("TeacherID_AddressLine2", v) Then v = Tortenix.Xperios.Models.XperiosLanguage.GetLanguageString("AddressLine2", "Address Line 2")
+            If Not Me.UserGetLabelDsc("TeacherID_AddressLine2", v) Then v = XperiosLanguage.GetLanguageString("AddressLine2", "Address Line 2")
             Return v
         End Get
     End Property
@@ -511,7 +511,7 @@ Partial Public Class RequestConnectionViewModel
     Public ReadOnly Property TeacherID_Town_Label As String
         Get
             Dim v As String = ""
-            If Not Me.UserGetLabelDsc("TeacherID_Town", v) Then v = Tortenix.Xperios.Models.XperiosLanguage.GetLanguageString("Town", "Town")
+            If Not Me.UserGetLabelDsc("TeacherID_Town", v) Then v = XperiosLanguage.GetLanguageString("Town", "Town")
             Return v
         End Get
     End Property
@@ -565,7 +565,7 @@ Partial Public Class RequestConnectionViewModel
     Public ReadOnly Property TeacherID_County_Label As String
         Get
             Dim v As String = ""
-            If Not Me.UserGetLabelDsc("TeacherID_County", v) Then v = Tortenix.Xperios.Models.XperiosLanguage.GetLanguageString("County", "County")
+            If Not Me.UserGetLabelDsc("TeacherID_County", v) Then v = XperiosLanguage.GetLanguageString("County", "County")
             Return v
         End Get
     End Property
@@ -619,7 +619,7 @@ Partial Public Class RequestConnectionViewModel
     Public ReadOnly Property TeacherID_PostCode_Label As String
         Get
             Dim v As String = ""
-            If Not Me.UserGetLabelDsc("TeacherID_PostCode", v) Then v = Tortenix.Xperios.Models.XperiosLanguage.GetLanguageString("PostCode", "Post Code")
+            If Not Me.UserGetLabelDsc("TeacherID_PostCode", v) Then v = XperiosLanguage.GetLanguageString("PostCode", "Post Code")
             Return v
         End Get
     End Property
@@ -677,7 +677,7 @@ Partial Public Class RequestConnectionViewModel
     Public ReadOnly Property TeacherID_ZendevioContactID_Label As String
         Get
             Dim v As String = ""
-            If Not Me.UserGetLabelDsc("TeacherID_ZendevioContactID", v) Then v = Tortenix.Xperios.Models.XperiosLanguage.GetLanguageString("ZendevioContactID", "Zendevio Contact ID")
+            If Not Me.UserGetLabelDsc("TeacherID_ZendevioContactID", v) Then v = XperiosLanguage.GetLanguageString("ZendevioContactID", "Zendevio Contact ID")
             Return v
         End Get
     End Property
@@ -734,7 +734,7 @@ Partial Public Class RequestConnectionViewModel
     Public ReadOnly Property TeacherID_BlockAllCommunication_Label As String
         Get
             Dim v As String = ""
-            If Not Me.UserGetLabelDsc("TeacherID_BlockAllCommunication", v) Then v = Tortenix.Xperios.Models.XperiosLanguage.GetLanguageString("BlockAllCommunication", "Block All Communication")
+            If Not Me.UserGetLabelDsc("TeacherID_BlockAllCommunication", v) Then v = XperiosLanguage.GetLanguageString("BlockAllCommunication", "Block All Communication")
             Return v
         End Get
     End Property

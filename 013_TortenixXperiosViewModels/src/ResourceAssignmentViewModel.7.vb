@@ -18,7 +18,7 @@ Partial Public Class ResourceAssignmentViewModel
         ' the caption is looked up under the bare field name, with the English text as the
         ' fallback.
         IF UserGetLabelDsc("HireID_DepositRequired", strLabel) = False Then
-            strLabel = Core.XperiosLanguage.GetLanguageString("DepositRequired", "Deposit Required")
+            strLabel = XperiosLanguage.GetLanguageString("DepositRequired", "Deposit Required")
         End If
         Return strLabel
     End Get
@@ -73,7 +73,7 @@ Partial Public Class ResourceAssignmentViewModel
     Get
         Dim strLabel As String = ""
         IF UserGetLabelDsc("HireID_VATCode", strLabel) = False Then
-            strLabel = Core.XperiosLanguage.GetLanguageString("VATCode", "VATCode")
+            strLabel = XperiosLanguage.GetLanguageString("VATCode", "VATCode")
         End If
         Return strLabel
     End Get
@@ -117,7 +117,7 @@ Partial Public Class ResourceAssignmentViewModel
     Get
         Dim strLabel As String = ""
         IF UserGetLabelDsc("HireID_FirstName", strLabel) = False Then
-            strLabel = Core.XperiosLanguage.GetLanguageString("FirstName", "First Name")
+            strLabel = XperiosLanguage.GetLanguageString("FirstName", "First Name")
         End If
         Return strLabel
     End Get
@@ -163,7 +163,7 @@ Partial Public Class ResourceAssignmentViewModel
     Get
         Dim strLabel As String = ""
         IF UserGetLabelDsc("HireID_LastName", strLabel) = False Then
-            strLabel = Core.XperiosLanguage.GetLanguageString("LastName", "Last Name")
+            strLabel = XperiosLanguage.GetLanguageString("LastName", "Last Name")
         End If
         Return strLabel
     End Get
@@ -210,7 +210,7 @@ Partial Public Class ResourceAssignmentViewModel
     Get
         Dim strLabel As String = ""
         IF UserGetLabelDsc("HireID_BlockAllCommunication", strLabel) = False Then
-            strLabel = Core.XperiosLanguage.GetLanguageString("BlockAllCommunication", "Block All Communication")
+            strLabel = XperiosLanguage.GetLanguageString("BlockAllCommunication", "Block All Communication")
         End If
         Return strLabel
     End Get
@@ -258,7 +258,7 @@ Partial Public Class ResourceAssignmentViewModel
     Get
         Dim strLabel As String = ""
         IF UserGetLabelDsc("HireID_Individual", strLabel) = False Then
-            strLabel = Core.XperiosLanguage.GetLanguageString("Individual", "Individual")
+            strLabel = XperiosLanguage.GetLanguageString("Individual", "Individual")
         End If
         Return strLabel
     End Get
@@ -303,7 +303,7 @@ Partial Public Class ResourceAssignmentViewModel
     Get
         Dim strLabel As String = ""
         IF UserGetLabelDsc("HireID_DebtorFirstName", strLabel) = False Then
-            strLabel = Core.XperiosLanguage.GetLanguageString("DebtorFirstName", "Debtor First Name")
+            strLabel = XperiosLanguage.GetLanguageString("DebtorFirstName", "Debtor First Name")
         End If
         Return strLabel
     End Get
@@ -349,7 +349,7 @@ Partial Public Class ResourceAssignmentViewModel
     Get
         Dim strLabel As String = ""
         IF UserGetLabelDsc("HireID_DebtorLastName", strLabel) = False Then
-            strLabel = Core.XperiosLanguage.GetLanguageString("DebtorLastName", "Debtor Last Name")
+            strLabel = XperiosLanguage.GetLanguageString("DebtorLastName", "Debtor Last Name")
         End If
         Return strLabel
     End Get
@@ -393,7 +393,7 @@ Partial Public Class ResourceAssignmentViewModel
     Get
         Dim strLabel As String = ""
         IF UserGetLabelDsc("HireID_DebtorContactName", strLabel) = False Then
-            strLabel = Core.XperiosLanguage.GetLanguageString("DebtorContactName", "Debtor Contact Name")
+            strLabel = XperiosLanguage.GetLanguageString("DebtorContactName", "Debtor Contact Name")
         End If
         Return strLabel
     End Get
@@ -440,7 +440,7 @@ Partial Public Class ResourceAssignmentViewModel
     Get
         Dim strLabel As String = ""
         IF UserGetLabelDsc("HireID_DebtorBlockAllCommunication", strLabel) = False Then
-            strLabel = Core.XperiosLanguage.GetLanguageString("DebtorBlockAllCommunication", "Debtor Block All Communication")
+            strLabel = XperiosLanguage.GetLanguageString("DebtorBlockAllCommunication", "Debtor Block All Communication")
         End If
         Return strLabel
     End Get
@@ -483,7 +483,7 @@ Partial Public Class ResourceAssignmentViewModel
     Get
         Dim strLabel As String = ""
         IF UserGetLabelDsc("HireID_ResourceGroupDsc", strLabel) = False Then
-            strLabel = Core.XperiosLanguage.GetLanguageString("ResourceGroupDsc", "Resource Group")
+            strLabel = XperiosLanguage.GetLanguageString("ResourceGroupDsc", "Resource Group")
         End If
         Return strLabel
     End Get
@@ -529,7 +529,7 @@ Partial Public Class ResourceAssignmentViewModel
     Get
         Dim strLabel As String = ""
         IF UserGetLabelDsc("HireID_ServiceTypeDsc", strLabel) = False Then
-            strLabel = Core.XperiosLanguage.GetLanguageString("ServiceTypeDsc", "Service Type")
+            strLabel = XperiosLanguage.GetLanguageString("ServiceTypeDsc", "Service Type")
         End If
         Return strLabel
     End Get
@@ -575,7 +575,7 @@ Partial Public Class ResourceAssignmentViewModel
     Get
         Dim strLabel As String = ""
         IF UserGetLabelDsc("HireID_ServiceTypeCategory", strLabel) = False Then
-            strLabel = Core.XperiosLanguage.GetLanguageString("ServiceTypeCategory", "Service Type Category")
+            strLabel = XperiosLanguage.GetLanguageString("ServiceTypeCategory", "Service Type Category")
         End If
         Return strLabel
     End Get
@@ -618,7 +618,7 @@ Partial Public Class ResourceAssignmentViewModel
     Get
         Dim strLabel As String = ""
         IF UserGetLabelDsc("HireID_ProgressedTo", strLabel) = False Then
-            strLabel = Core.XperiosLanguage.GetLanguageString("ProgressedTo", "Progressed To")
+            strLabel = XperiosLanguage.GetLanguageString("ProgressedTo", "Progressed To")
         End If
         Return strLabel
     End Get
@@ -665,7 +665,7 @@ Partial Public Class ResourceAssignmentViewModel
     Get
         Dim strLabel As String = ""
         IF UserGetLabelDsc("HireID_ProgressedFrom", strLabel) = False Then
-            strLabel = Core.XperiosLanguage.GetLanguageString("ProgressedFrom", "Progressed From")
+            strLabel = XperiosLanguage.GetLanguageString("ProgressedFrom", "Progressed From")
         End If
         Return strLabel
     End Get
@@ -726,7 +726,7 @@ Partial Public Class ResourceAssignmentViewModel
     Get
         Dim strLabel As String = ""
         IF UserGetLabelDsc("HireID_ProgressedNotification", strLabel) = False Then
-            strLabel = Core.XperiosLanguage.GetLanguageString("ProgressedNotification", "Progressed Notification")
+            strLabel = XperiosLanguage.GetLanguageString("ProgressedNotification", "Progressed Notification")
         End If
         Return strLabel
     End Get
@@ -806,7 +806,7 @@ Partial Public Class ResourceAssignmentViewModel
     Get
         Dim strLabel As String = ""
         IF UserGetLabelDsc("HireID_TuitionStatus", strLabel) = False Then
-            strLabel = Core.XperiosLanguage.GetLanguageString("TuitionStatus", "Tuition Status")
+            strLabel = XperiosLanguage.GetLanguageString("TuitionStatus", "Tuition Status")
         End If
         Return strLabel
     End Get

@@ -87,7 +87,7 @@ Public Class ResourceTypeViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.ViewModeEnum.List
+                        Case TortenixCoreEnums.ViewModeEnum.List
                             Return True
                         Case Else
                             Return True
@@ -156,7 +156,7 @@ Public Class ResourceTypeViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.ViewModeEnum.List
+                        Case TortenixCoreEnums.ViewModeEnum.List
                             Return True
                         Case Else
                             Return True
@@ -219,7 +219,7 @@ Public Class ResourceTypeViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.ViewModeEnum.List
+                        Case TortenixCoreEnums.ViewModeEnum.List
                             Return True
                         Case Else
                             Return True
@@ -286,7 +286,7 @@ Public Class ResourceTypeViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.ViewModeEnum.List
+                        Case TortenixCoreEnums.ViewModeEnum.List
                             ' In list view, an empty description hides the field unless user code
                             ' forces Show.
                             If ResourceTypeDsc = "" Then

@@ -28,7 +28,7 @@ Partial Public Class ResourceViewModel
             Select Case UserCodeCheckVisibility("TeacherID_FirstName")
                 Case CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.Core.ViewModes.Standard
+                        Case TortenixCoreEnums.ViewModes.Standard
                             ' In Visual Basic, Nothing = "" is True, so a missing teacher
                             ' lookup hides the field as well.
                             If TeacherID_FirstName = "" Then Return False
@@ -78,7 +78,7 @@ Partial Public Class ResourceViewModel
             Select Case UserCodeCheckVisibility("TeacherID_LastName")
                 Case CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.Core.ViewModes.Standard
+                        Case TortenixCoreEnums.ViewModes.Standard
                             If TeacherID_LastName = "" Then Return False
                             Return True
                         Case Else
@@ -119,7 +119,7 @@ Partial Public Class ResourceViewModel
             Select Case UserCodeCheckVisibility("TeacherID_Email")
                 Case CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.Core.ViewModes.Standard
+                        Case TortenixCoreEnums.ViewModes.Standard
                             If TeacherID_Email = "" Then Return False
                             Return True
                         Case Else
@@ -160,7 +160,7 @@ Partial Public Class ResourceViewModel
             Select Case UserCodeCheckVisibility("TeacherID_WorkEmail")
                 Case CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.Core.ViewModes.Standard
+                        Case TortenixCoreEnums.ViewModes.Standard
                             If TeacherID_WorkEmail = "" Then Return False
                             Return True
                         Case Else
@@ -201,7 +201,7 @@ Partial Public Class ResourceViewModel
             Select Case UserCodeCheckVisibility("TeacherID_Mobile1")
                 Case CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.Core.ViewModes.Standard
+                        Case TortenixCoreEnums.ViewModes.Standard
                             If TeacherID_Mobile1 = "" Then Return False
                             Return True
                         Case Else
@@ -242,7 +242,7 @@ Partial Public Class ResourceViewModel
             Select Case UserCodeCheckVisibility("TeacherID_AddressLine1")
                 Case CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.Core.ViewModes.Standard
+                        Case TortenixCoreEnums.ViewModes.Standard
                             If TeacherID_AddressLine1 = "" Then Return False
                             Return True
                         Case Else
@@ -283,7 +283,7 @@ Partial Public Class ResourceViewModel
             Select Case UserCodeCheckVisibility("TeacherID_AddressLine2")
                 Case CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.Core.ViewModes.Standard
+                        Case TortenixCoreEnums.ViewModes.Standard
                             If TeacherID_AddressLine2 = "" Then Return False
                             Return True
                         Case Else
@@ -324,7 +324,7 @@ Partial Public Class ResourceViewModel
             Select Case UserCodeCheckVisibility("TeacherID_Town")
                 Case CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.Core.ViewModes.Standard
+                        Case TortenixCoreEnums.ViewModes.Standard
                             If TeacherID_Town = "" Then Return False
                             Return True
                         Case Else
@@ -365,7 +365,7 @@ Partial Public Class ResourceViewModel
             Select Case UserCodeCheckVisibility("TeacherID_County")
                 Case CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.Core.ViewModes.Standard
+                        Case TortenixCoreEnums.ViewModes.Standard
                             If TeacherID_County = "" Then Return False
                             Return True
                         Case Else
@@ -406,7 +406,7 @@ Partial Public Class ResourceViewModel
             Select Case UserCodeCheckVisibility("TeacherID_PostCode")
                 Case CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.Core.ViewModes.Standard
+                        Case TortenixCoreEnums.ViewModes.Standard
                             If TeacherID_PostCode = "" Then Return False
                             Return True
                         Case Else
@@ -447,7 +447,7 @@ Partial Public Class ResourceViewModel
             Select Case UserCodeCheckVisibility("TeacherID_ZendevioContactID")
                 Case CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.Core.ViewModes.Standard
+                        Case TortenixCoreEnums.ViewModes.Standard
                             ' A Guid has no empty-string form, so the test is for Nothing. The
                             ' field is hidden when the teacher has no value or there is no
                             ' teacher lookup.

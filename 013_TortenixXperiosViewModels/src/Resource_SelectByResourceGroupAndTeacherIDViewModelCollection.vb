@@ -60,7 +60,7 @@ Public Class Resource_SelectByResourceGroupAndTeacherIDViewModelCollection
         End If
         ' This runs whether or not the load succeeded, so the current record is reset to the first
         ' one even after a failed reply.
-        RefreshCollectionList(Tortenix.Core.DataEnums.SetCurrentRecordEnum.First)
+        RefreshCollectionList(Tortenix.Xperios.Core.DataEnums.SetCurrentRecordEnum.First)
     End Function
 
 End Class

@@ -108,12 +108,12 @@ Public Class Resource_SelectBySchoolIDViewModel
             ' Visible_Checked shows the field in every mode except View, where it shows only when
             ' it holds a value. Any other result hides it.
             Select Case UserCodeCheckVisibility("ActivityDsc")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_False
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_True
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_Checked
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_Checked
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
                         ' VB string comparison treats Nothing as equal to "", so a missing value
                         ' hides the field just as an empty one does.
                         If ActivityDsc = "" Then
@@ -191,14 +191,14 @@ Public Class Resource_SelectBySchoolIDViewModel
     ReadOnly Property Archive_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility("Archive")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_False
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_True
                     Return True
                 ' Archive is a Boolean and always has a value, so Visible_Checked shows it in
                 ' every view mode, including View.
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_Checked
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_Checked
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
                     End If
                     Return True
                 Case Else
@@ -269,12 +269,12 @@ Public Class Resource_SelectBySchoolIDViewModel
     ReadOnly Property DebtorFirstName_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility("DebtorFirstName")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_False
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_True
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_Checked
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_Checked
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
                         If DebtorFirstName = "" Then
                             Return False
                         Else
@@ -352,12 +352,12 @@ Public Class Resource_SelectBySchoolIDViewModel
     ReadOnly Property DebtorLastName_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility("DebtorLastName")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_False
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_True
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_Checked
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_Checked
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
                         If DebtorLastName = "" Then
                             Return False
                         Else
@@ -434,12 +434,12 @@ Public Class Resource_SelectBySchoolIDViewModel
     ReadOnly Property LocationSection_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility("LocationSection")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_False
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_True
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_Checked
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_Checked
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
                         ' Nothing and "" both count as empty here, so in View mode either hides
                         ' the field.
                         If LocationSection = "" Then
@@ -516,12 +516,12 @@ Public Class Resource_SelectBySchoolIDViewModel
     ReadOnly Property Make_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility("Make")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_False
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_True
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_Checked
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_Checked
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
                         ' Nothing and "" both count as empty here, so in View mode either hides
                         ' the field.
                         If Make = "" Then
@@ -598,12 +598,12 @@ Public Class Resource_SelectBySchoolIDViewModel
     ReadOnly Property Model_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility("Model")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_False
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_True
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_Checked
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_Checked
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
                         ' Nothing and "" both count as empty here, so in View mode either hides
                         ' the field.
                         If Model = "" Then
@@ -681,12 +681,12 @@ Public Class Resource_SelectBySchoolIDViewModel
     ReadOnly Property PupilFirstName_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility("PupilFirstName")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_False
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_True
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_Checked
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_Checked
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
                         If PupilFirstName = "" Then
                             Return False
                         Else
@@ -763,12 +763,12 @@ Public Class Resource_SelectBySchoolIDViewModel
     ReadOnly Property PupilLastName_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility("PupilLastName")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_False
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_True
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_Checked
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_Checked
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
                         If PupilLastName = "" Then
                             Return False
                         Else
@@ -844,12 +844,12 @@ Public Class Resource_SelectBySchoolIDViewModel
     ReadOnly Property RefID_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility("RefID")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_False
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_True
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_Checked
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_Checked
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
                         ' Nothing and "" both count as empty here, so in View mode either hides
                         ' the field.
                         If RefID = "" Then
@@ -926,12 +926,12 @@ Public Class Resource_SelectBySchoolIDViewModel
     ReadOnly Property ResourceDsc_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility("ResourceDsc")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_False
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_True
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_Checked
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_Checked
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
                         ' Nothing and "" both count as empty here, so in View mode either hides
                         ' the field.
                         If ResourceDsc = "" Then
@@ -1005,14 +1005,14 @@ Public Class Resource_SelectBySchoolIDViewModel
     ReadOnly Property ResourceGroup_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility("ResourceGroup")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_False
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_True
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_Checked
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_Checked
                     ' There is no empty test for this Guid. Visible_Checked shows ResourceGroup in
                     ' every view mode.
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
                     End If
                     Return True
                 Case Else
@@ -1083,12 +1083,12 @@ Public Class Resource_SelectBySchoolIDViewModel
     ReadOnly Property ResourceGroupDsc_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility("ResourceGroupDsc")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_False
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_True
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_Checked
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_Checked
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
                         ' Nothing and "" both count as empty here, so in View mode either hides
                         ' the field.
                         If ResourceGroupDsc = "" Then
@@ -1163,14 +1163,14 @@ Public Class Resource_SelectBySchoolIDViewModel
     ReadOnly Property ResourceID_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility("ResourceID")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_False
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_True
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_Checked
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_Checked
                     ' There is no empty test for this Guid. Visible_Checked shows ResourceID in
                     ' every view mode.
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
                     End If
                     Return True
                 Case Else
@@ -1240,12 +1240,12 @@ Public Class Resource_SelectBySchoolIDViewModel
     ReadOnly Property ResourceStatus_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility("ResourceStatus")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_False
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_True
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_Checked
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_Checked
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
                         ' 0 counts as "no status". In View mode a status of 0 hides the field and
                         ' any other number, such as 1, shows it.
                         If ResourceStatus = 0 Then
@@ -1323,12 +1323,12 @@ Public Class Resource_SelectBySchoolIDViewModel
     ReadOnly Property ResourceTypeDsc_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility("ResourceTypeDsc")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_False
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_True
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_Checked
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_Checked
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
                         If ResourceTypeDsc = "" Then
                             Return False
                         Else
@@ -1429,12 +1429,12 @@ Public Class Resource_SelectBySchoolIDViewModel
     ReadOnly Property TuitionApplicant_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility("TuitionApplicant")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_False
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_True
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_Checked
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_Checked
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
                         ' For a nullable Guid, "empty" means no value. The Guid itself is not
                         ' inspected.
                         If TuitionApplicant.HasValue = False Then
@@ -1558,12 +1558,12 @@ Public Class Resource_SelectBySchoolIDViewModel
     ReadOnly Property TuitionApplicantAssignedDate_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility("TuitionApplicantAssignedDate")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_False
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_True
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_Checked
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible_Checked
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
                         ' For a nullable date, "empty" means no value. In View mode an unset date
                         ' hides the field.
                         If TuitionApplicantAssignedDate.HasValue = False Then

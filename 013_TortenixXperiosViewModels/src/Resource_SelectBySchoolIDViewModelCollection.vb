@@ -98,7 +98,7 @@ Public Class Resource_SelectBySchoolIDViewModelCollection
 		
 		' This runs even when the reply failed, so the current selection is refreshed while
 		' the list keeps its previous entries.
-		RefreshCollectionList(Tortenix.Core.DataEnums.SetCurrentRecordEnum.SearchIfIsNothing)
+		RefreshCollectionList(Tortenix.Xperios.Core.DataEnums.SetCurrentRecordEnum.SearchIfIsNothing)
 		
 	End Function
 	

@@ -49,7 +49,7 @@ Partial Public Class ServiceRequestViewModel
             ' In the designer there is no loaded record, so fixed placeholder text is
             ' returned. Because the text is non-empty, Debtor_PostCode_Visible shows the field
             ' at design time even in read-only mode.
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return "(PostCode Value)"
+            If Bootstrapper.IsDesignMode Then Return "(PostCode Value)"
             ' The null-conditional yields Nothing when no debtor is loaded instead of
             ' throwing. Debtor_PostCode_Visible then treats that the same as an empty
             ' postcode.
@@ -92,7 +92,7 @@ Partial Public Class ServiceRequestViewModel
     <VSEditor("tblContact", "Email", MaxLength:=100)> _
     Public ReadOnly Property Debtor_Email() As String
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return "(Email Value)"
+            If Bootstrapper.IsDesignMode Then Return "(Email Value)"
             Return Debtor_DebtorLK?.Email
         End Get
     End Property
@@ -125,7 +125,7 @@ Partial Public Class ServiceRequestViewModel
     <VSEditor("tblContact", "FinanceEmail", MaxLength:=100)> _
     Public ReadOnly Property Debtor_FinanceEmail() As String
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return "(FinanceEmail Value)"
+            If Bootstrapper.IsDesignMode Then Return "(FinanceEmail Value)"
             Return Debtor_DebtorLK?.FinanceEmail
         End Get
     End Property
@@ -158,7 +158,7 @@ Partial Public Class ServiceRequestViewModel
     <VSEditor("tblContact", "Mobile1", MaxLength:=20)> _
     Public ReadOnly Property Debtor_Mobile1() As String
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return "(Mobile1 Value)"
+            If Bootstrapper.IsDesignMode Then Return "(Mobile1 Value)"
             Return Debtor_DebtorLK?.Mobile1
         End Get
     End Property
@@ -191,7 +191,7 @@ Partial Public Class ServiceRequestViewModel
     <VSEditor("tblContact", "LandLine1", MaxLength:=20)> _
     Public ReadOnly Property Debtor_LandLine1() As String
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return "(LandLine1 Value)"
+            If Bootstrapper.IsDesignMode Then Return "(LandLine1 Value)"
             Return Debtor_DebtorLK?.LandLine1
         End Get
     End Property
@@ -224,7 +224,7 @@ Partial Public Class ServiceRequestViewModel
     <VSEditor("tblContact", "ZendevioContactID")> _
     Public ReadOnly Property Debtor_ZendevioContactID() As Guid?
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
+            If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Return Debtor_DebtorLK?.ZendevioContactID
         End Get
     End Property
@@ -261,7 +261,7 @@ Partial Public Class ServiceRequestViewModel
     Public ReadOnly Property Debtor_BlockAllCommunication() As Boolean
         Get
             ' Design mode returns False, so the field renders without a loaded record.
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return False
+            If Bootstrapper.IsDesignMode Then Return False
             Return Debtor_DebtorLK?.BlockAllCommunication
         End Get
     End Property
@@ -327,7 +327,7 @@ Partial Public Class ServiceRequestViewModel
     <VSEditor("tblProspectusItem", "Prospectus")> _
     Public ReadOnly Property ProspectusItem_Prospectus() As Guid?
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
+            If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Return ProspectusItem_ProspectusItemLK?.Prospectus
         End Get
     End Property
@@ -362,7 +362,7 @@ Partial Public Class ServiceRequestViewModel
     <VSEditor("tblProspectusItem", "VenueID")> _
     Public ReadOnly Property ProspectusItem_VenueID() As Guid?
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
+            If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Return ProspectusItem_ProspectusItemLK?.VenueID
         End Get
     End Property
@@ -396,7 +396,7 @@ Partial Public Class ServiceRequestViewModel
     <VSEditor("tblProspectusItem", "ServiceType")> _
     Public ReadOnly Property ProspectusItem_ServiceType() As Guid
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
+            If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Return ProspectusItem_ProspectusItemLK?.ServiceType
         End Get
     End Property
@@ -430,7 +430,7 @@ Partial Public Class ServiceRequestViewModel
     <VSEditor("tblProspectusItem", "HireAvailable")> _
     Public ReadOnly Property ProspectusItem_HireAvailable() As Boolean
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return False
+            If Bootstrapper.IsDesignMode Then Return False
             Return ProspectusItem_ProspectusItemLK?.HireAvailable
         End Get
     End Property
@@ -463,7 +463,7 @@ Partial Public Class ServiceRequestViewModel
     <VSEditor("tblProspectusItem", "AdditionalInformationForm")> _
     Public ReadOnly Property ProspectusItem_AdditionalInformationForm() As Guid?
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
+            If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Return ProspectusItem_ProspectusItemLK?.AdditionalInformationForm
         End Get
     End Property
@@ -499,7 +499,7 @@ Partial Public Class ServiceRequestViewModel
     <VSEditor("tblProspectusItem", "HireInformationForm")> _
     Public ReadOnly Property ProspectusItem_HireInformationForm() As Guid?
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
+            If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Return ProspectusItem_ProspectusItemLK?.HireInformationForm
         End Get
     End Property
@@ -535,7 +535,7 @@ Partial Public Class ServiceRequestViewModel
     <VSEditor("tblProspectusItem", "RequestCurrentLevel")> _
     Public ReadOnly Property ProspectusItem_RequestCurrentLevel() As Boolean
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return False
+            If Bootstrapper.IsDesignMode Then Return False
             Return ProspectusItem_ProspectusItemLK?.RequestCurrentLevel
         End Get
     End Property
@@ -574,7 +574,7 @@ Partial Public Class ServiceRequestViewModel
         Get
             ' Design mode returns 1 for the ages and school years. For the school years this
             ' passes the read-only test, since 1 <> 0.
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return 1
+            If Bootstrapper.IsDesignMode Then Return 1
             Return ProspectusItem_ProspectusItemLK?.AgeFrom
         End Get
     End Property
@@ -607,7 +607,7 @@ Partial Public Class ServiceRequestViewModel
     <VSEditor("tblProspectusItem", "AgeTo")> _
     Public ReadOnly Property ProspectusItem_AgeTo() As Byte
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return 1
+            If Bootstrapper.IsDesignMode Then Return 1
             Return ProspectusItem_ProspectusItemLK?.AgeTo
         End Get
     End Property
@@ -640,7 +640,7 @@ Partial Public Class ServiceRequestViewModel
     <VSEditor("tblProspectusItem", "FromSchoolYear")> _
     Public ReadOnly Property ProspectusItem_FromSchoolYear() As Integer
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return 1
+            If Bootstrapper.IsDesignMode Then Return 1
             ' When ProspectusItem_ProspectusItemLK is set, the stored year is returned as is.
             ' Nothing here limits it to the AgeFrom to AgeTo range or orders it against
             ' ToSchoolYear.
@@ -680,7 +680,7 @@ Partial Public Class ServiceRequestViewModel
     <VSEditor("tblProspectusItem", "ToSchoolYear")> _
     Public ReadOnly Property ProspectusItem_ToSchoolYear() As Integer
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return 1
+            If Bootstrapper.IsDesignMode Then Return 1
             Return ProspectusItem_ProspectusItemLK?.ToSchoolYear
         End Get
     End Property
@@ -716,7 +716,7 @@ Partial Public Class ServiceRequestViewModel
     <VSEditor("tblProspectusItem", "TeacherID")> _
     Public ReadOnly Property ProspectusItem_TeacherID() As Guid?
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
+            If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Return ProspectusItem_ProspectusItemLK?.TeacherID
         End Get
     End Property
@@ -751,7 +751,7 @@ Partial Public Class ServiceRequestViewModel
     <VSEditor("tblProspectusItem", "Activity")> _
     Public ReadOnly Property ProspectusItem_Activity() As Guid?
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
+            If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Return ProspectusItem_ProspectusItemLK?.Activity
         End Get
     End Property

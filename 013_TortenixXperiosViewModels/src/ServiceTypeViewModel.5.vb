@@ -149,7 +149,7 @@ Partial Public Class ServiceTypeViewModel
                 ' In View mode a period of 0 hides the field. That includes the 0 returned when no
                 ' record or lookup is available. In other modes the field always shows so a value
                 ' can be entered.
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified : If ViewMode = Core.ViewModeEnum.View Then If ProgressActivitiesReminderPeriod = Nothing Then Return False Else Return True Else Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified : If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then If ProgressActivitiesReminderPeriod = Nothing Then Return False Else Return True Else Return True
                 Case Else : Return False
             End Select
         End Get
@@ -317,7 +317,7 @@ Partial Public Class ServiceTypeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 ' The comparison with "" is also true for Nothing, so in View mode an unset or
                 ' empty status hides the field.
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified : If ViewMode = Core.ViewModeEnum.View Then If ProgressPlansStatus = "" Then Return False Else Return True Else Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified : If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then If ProgressPlansStatus = "" Then Return False Else Return True Else Return True
                 Case Else : Return False
             End Select
         End Get
@@ -563,7 +563,7 @@ Partial Public Class ServiceTypeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 ' In View mode an empty or unset address hides the field, since Nothing compares
                 ' equal to "".
-                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified : If ViewMode = Core.ViewModeEnum.View Then If ReplyEmail = "" Then Return False Else Return True Else Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified : If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then If ReplyEmail = "" Then Return False Else Return True Else Return True
                 Case Else : Return False
             End Select
         End Get

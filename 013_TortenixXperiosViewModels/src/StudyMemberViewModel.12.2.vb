@@ -4,7 +4,7 @@ Partial Public Class StudyMemberViewModel
     <Core.VSEditor("tblLeaveReason", "Archive")>
     Public ReadOnly Property LeaveReason_Archive() As Boolean
         Get
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then Return False
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return False
             Dim parentLKLeaveReason As LKLeaveReasonViewModel = Me.LeaveReason_LeaveReasonLK
             If parentLKLeaveReason Is Nothing Then Return False
             Return parentLKLeaveReason.Archive
@@ -63,7 +63,7 @@ Partial Public Class StudyMemberViewModel
         Get
             ' The design-mode check comes before the lookup access, so the designer never starts a
             ' pupil load.
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then Return "(" & "DisplayName" & ")"
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return "(" & "DisplayName" & ")"
             ' This goes through PupilID_PupilLK, so reading it can start the background load.
             Dim parentLKPupil As LKPupilViewModel = Me.PupilID_PupilLK
             ' While the pupil is missing or loading, the display name is Nothing rather than an
@@ -75,7 +75,7 @@ Partial Public Class StudyMemberViewModel
     <Core.VSEditor("tblPupil", "SEN", MaxLength:=4)>
     Public ReadOnly Property [PupilID_SEN]() As String
         Get
-            If Core.ViewModels.Bootstrapper.IsDesignMode Then Return "(" & "SEN Value" & ")"
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return "(" & "SEN Value" & ")"
             Dim parentLKPupil As LKPupilViewModel = Me.PupilID_PupilLK
             If parentLKPupil Is Nothing Then Return Nothing
             Return parentLKPupil.SEN

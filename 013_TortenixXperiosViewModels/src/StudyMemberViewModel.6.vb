@@ -23,7 +23,7 @@ Partial Public Class StudyMemberViewModel
             ' A user override takes precedence over the view mode. Hide and Show decide the result
             ' outright, and only Notspecified falls through to the ViewMode rules.
             Select Case UserCodeCheckVisibility("Debtor_Archive")
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' With no override, the archive flag is visible in every view mode, including
                     ' modes not listed here.
                     Select Case ViewMode
@@ -37,9 +37,9 @@ Partial Public Class StudyMemberViewModel
                             Return True
                     End Select
 
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 ' Any CheckVisibilityEnum value other than the three handled hides the field. An
                 ' unrecognised ViewMode under Notspecified shows it instead.
@@ -103,7 +103,7 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property InvoiceTransID_TransNo_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("InvoiceTransID_TransNo")
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
                         Case TortenixEnums.PopupModeEnum.create
                             ' This compares with 0, so in create mode the number is hidden both
@@ -117,9 +117,9 @@ Partial Public Class StudyMemberViewModel
                             Return True
                     End Select
 
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case Else
                     Return False
@@ -182,7 +182,7 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property InvoiceTransID_TransDate_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("InvoiceTransID_TransDate")
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
                         Case TortenixEnums.PopupModeEnum.create
                             ' Comparing with Nothing compares with DateTime.MinValue. In create
@@ -197,9 +197,9 @@ Partial Public Class StudyMemberViewModel
                             Return True
                     End Select
 
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case Else
                     Return False
@@ -242,7 +242,7 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property InvoiceTransID_Debtor_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("InvoiceTransID_Debtor")
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
                         Case TortenixEnums.PopupModeEnum.create
                             ' Debtor is shown in every mode regardless of its value. Fields such
@@ -256,9 +256,9 @@ Partial Public Class StudyMemberViewModel
                             Return True
                     End Select
 
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case Else
                     Return False
@@ -318,7 +318,7 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property InvoiceTransID_TransValue_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("InvoiceTransID_TransValue")
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
                         Case TortenixEnums.PopupModeEnum.create
                             ' Comparing with Nothing compares with 0. In create mode the value
@@ -333,9 +333,9 @@ Partial Public Class StudyMemberViewModel
                             Return True
                     End Select
 
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case Else
                     Return False
@@ -391,7 +391,7 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property InvoiceTransID_PaidValue_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("InvoiceTransID_PaidValue")
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
                         Case TortenixEnums.PopupModeEnum.create
                             ' The field is hidden in create mode whenever PaidValue is 0, whether
@@ -405,9 +405,9 @@ Partial Public Class StudyMemberViewModel
                             Return True
                     End Select
 
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case Else
                     Return False
@@ -484,7 +484,7 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property InvoiceTransID_Status_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("InvoiceTransID_Status")
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
                         Case TortenixEnums.PopupModeEnum.create
                             ' Visual Basic's = and <> treat a Nothing string as equal to "". So a
@@ -499,9 +499,9 @@ Partial Public Class StudyMemberViewModel
                             Return True
                     End Select
 
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case Else
                     Return False
@@ -517,11 +517,11 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property InvoiceTransID_Status_Disputed_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("InvoiceTransID_Status_Disputed")
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Return True
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case Else
                     Return False
@@ -532,11 +532,11 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property InvoiceTransID_Status_Normal_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("InvoiceTransID_Status_Normal")
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Return True
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case Else
                     Return False
@@ -547,11 +547,11 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property InvoiceTransID_Status_Pending_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("InvoiceTransID_Status_Pending")
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Return True
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case Else
                     Return False
@@ -562,11 +562,11 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property InvoiceTransID_Status_Review_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("InvoiceTransID_Status_Review")
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Return True
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case Else
                     Return False
@@ -607,7 +607,7 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property InvoiceTransID_OrderNo_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("InvoiceTransID_OrderNo")
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
                         Case TortenixEnums.PopupModeEnum.create
                             ' Nothing and "" compare equal here. The order number is hidden in
@@ -622,9 +622,9 @@ Partial Public Class StudyMemberViewModel
                             Return True
                     End Select
 
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case Else
                     Return False
@@ -665,7 +665,7 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property InvoiceTransID_InvoiceHeading_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("InvoiceTransID_InvoiceHeading")
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
                         Case TortenixEnums.PopupModeEnum.create
                             ' Same rule as OrderNo: a missing, null or empty heading hides the
@@ -679,9 +679,9 @@ Partial Public Class StudyMemberViewModel
                             Return True
                     End Select
 
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case Else
                     Return False
@@ -725,7 +725,7 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property InvoiceTransID_AcademicYear_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("InvoiceTransID_AcademicYear")
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
                         Case TortenixEnums.PopupModeEnum.create
                             Return True
@@ -737,9 +737,9 @@ Partial Public Class StudyMemberViewModel
                             Return True
                     End Select
 
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case Else
                     Return False
@@ -782,7 +782,7 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property InvoiceTransID_AcademicYearTerm_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("InvoiceTransID_AcademicYearTerm")
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
                         Case TortenixEnums.PopupModeEnum.create
                             ' In create mode the term is hidden when no record is loaded or the
@@ -796,9 +796,9 @@ Partial Public Class StudyMemberViewModel
                             Return True
                     End Select
 
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case Else
                     Return False
@@ -876,7 +876,7 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property InvoiceTransID_InvoiceType_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("InvoiceTransID_InvoiceType")
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
                         Case TortenixEnums.PopupModeEnum.create
                             Return True
@@ -888,9 +888,9 @@ Partial Public Class StudyMemberViewModel
                             Return True
                     End Select
 
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case Else
                     Return False
@@ -907,11 +907,11 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property InvoiceTransID_InvoiceType_YearlyInvoice_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("InvoiceTransID_InvoiceType_YearlyInvoice")
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Return True
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case Else
                     Return False
@@ -922,11 +922,11 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property InvoiceTransID_InvoiceType_AuditionInvoice_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("InvoiceTransID_InvoiceType_AuditionInvoice")
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Return True
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case Else
                     Return False
@@ -937,11 +937,11 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property InvoiceTransID_InvoiceType_EventInvoice_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("InvoiceTransID_InvoiceType_EventInvoice")
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Return True
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case Else
                     Return False
@@ -952,11 +952,11 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property InvoiceTransID_InvoiceType_StudyInvoice_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("InvoiceTransID_InvoiceType_StudyInvoice")
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Return True
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case Else
                     Return False
@@ -967,11 +967,11 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property InvoiceTransID_InvoiceType_ExamSessionInvoice_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("InvoiceTransID_InvoiceType_ExamSessionInvoice")
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Return True
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case Else
                     Return False
@@ -982,11 +982,11 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property InvoiceTransID_InvoiceType_ResourcePurchase_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("InvoiceTransID_InvoiceType_ResourcePurchase")
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Return True
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case Else
                     Return False
@@ -997,11 +997,11 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property InvoiceTransID_InvoiceType_TermlyInvoice_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("InvoiceTransID_InvoiceType_TermlyInvoice")
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Return True
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case Else
                     Return False
@@ -1044,7 +1044,7 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property InvoiceTransID_PaymentSchedule_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("InvoiceTransID_PaymentSchedule")
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
                         Case TortenixEnums.PopupModeEnum.create
                             ' In create mode the field is hidden when there is no record or no
@@ -1058,9 +1058,9 @@ Partial Public Class StudyMemberViewModel
                             Return True
                     End Select
 
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case Else
                     Return False
@@ -1105,7 +1105,7 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property InvoiceTransID_CreatedBy_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("InvoiceTransID_CreatedBy")
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
                         Case TortenixEnums.PopupModeEnum.create
                             Return True
@@ -1117,9 +1117,9 @@ Partial Public Class StudyMemberViewModel
                             Return True
                     End Select
 
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Models.Core.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case Else
                     Return False

@@ -33,11 +33,11 @@ Partial Public Class StudyMemberViewModel
             ' when it has no value, and every other view mode shows it. Any other enum value hides
             ' it.
             Select Case MyBase.UserCodeCheckVisibility("PupilID_Disability1")
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' Only Detail mode hides empty values. Other view modes fall through and show
                     ' the field even when it is empty.
                     If (Me.ViewMode = XperiosModalities.Detail) Then
@@ -91,11 +91,11 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property PupilID_Disability2_Visible() As Boolean
         Get
             Select Case MyBase.UserCodeCheckVisibility("PupilID_Disability2")
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     If (Me.ViewMode = XperiosModalities.Detail) Then
                         If (Me.PupilID_Disability2.HasValue = False) Then
                             Return False
@@ -136,11 +136,11 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property PupilID_Disability3_Visible() As Boolean
         Get
             Select Case MyBase.UserCodeCheckVisibility("PupilID_Disability3")
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     If (Me.ViewMode = XperiosModalities.Detail) Then
                         If (Me.PupilID_Disability3.HasValue = False) Then
                             Return False
@@ -181,11 +181,11 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property PupilID_Disability4_Visible() As Boolean
         Get
             Select Case MyBase.UserCodeCheckVisibility("PupilID_Disability4")
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     If (Me.ViewMode = XperiosModalities.Detail) Then
                         If (Me.PupilID_Disability4.HasValue = False) Then
                             Return False
@@ -226,11 +226,11 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property PupilID_Disability5_Visible() As Boolean
         Get
             Select Case MyBase.UserCodeCheckVisibility("PupilID_Disability5")
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     If (Me.ViewMode = XperiosModalities.Detail) Then
                         If (Me.PupilID_Disability5.HasValue = False) Then
                             Return False
@@ -271,11 +271,11 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property PupilID_Disability6_Visible() As Boolean
         Get
             Select Case MyBase.UserCodeCheckVisibility("PupilID_Disability6")
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     If (Me.ViewMode = XperiosModalities.Detail) Then
                         If (Me.PupilID_Disability6.HasValue = False) Then
                             Return False
@@ -316,11 +316,11 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property PupilID_Disability7_Visible() As Boolean
         Get
             Select Case MyBase.UserCodeCheckVisibility("PupilID_Disability7")
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     If (Me.ViewMode = XperiosModalities.Detail) Then
                         If (Me.PupilID_Disability7.HasValue = False) Then
                             Return False
@@ -361,11 +361,11 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property PupilID_Disability8_Visible() As Boolean
         Get
             Select Case MyBase.UserCodeCheckVisibility("PupilID_Disability8")
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     If (Me.ViewMode = XperiosModalities.Detail) Then
                         If (Me.PupilID_Disability8.HasValue = False) Then
                             Return False
@@ -410,11 +410,11 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property PupilID_SchoolYearOffset_Visible() As Boolean
         Get
             Select Case MyBase.UserCodeCheckVisibility("PupilID_SchoolYearOffset")
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     If (Me.ViewMode = XperiosModalities.Detail) Then
                         ' Comparing an Integer with Nothing tests against 0. In Detail mode an
                         ' offset of 0 is hidden just like a missing pupil, while 1 or -1 still
@@ -489,11 +489,11 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property PupilID_BeenInCare_Visible() As Boolean
         Get
             Select Case MyBase.UserCodeCheckVisibility("PupilID_BeenInCare")
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     If (Me.ViewMode = XperiosModalities.Detail) Then
                         ' VB string equality treats Nothing as equal to "". This hides the field
                         ' in Detail mode both when the stored code is empty and when there is no
@@ -515,11 +515,11 @@ Partial Public Class StudyMemberViewModel
             ' The per-option visibility for the BeenInCare choices has no Detail-mode test. With
             ' no override, each choice is always shown, even when the field itself is hidden.
             Select Case MyBase.UserCodeCheckVisibility("PupilID_BeenInCare_No")
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Return True
                 Case Else
                     Return False
@@ -532,11 +532,11 @@ Partial Public Class StudyMemberViewModel
             ' The override key is spelled "PerferNotToSay". User code must use that exact spelling
             ' to hide or show this option.
             Select Case MyBase.UserCodeCheckVisibility("PupilID_BeenInCare_PerferNotToSay")
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Return True
                 Case Else
                     Return False
@@ -547,11 +547,11 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property PupilID_BeenInCare_Yes_Visible() As Boolean
         Get
             Select Case MyBase.UserCodeCheckVisibility("PupilID_BeenInCare_Yes")
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Return True
                 Case Else
                     Return False
@@ -586,11 +586,11 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property PupilID_TimeInCare_Visible() As Boolean
         Get
             Select Case MyBase.UserCodeCheckVisibility("PupilID_TimeInCare")
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     If (Me.ViewMode = XperiosModalities.Detail) Then
                         ' Nothing and "" both compare equal to "". A blank value and a missing
                         ' pupil each hide the field in Detail mode.
@@ -637,11 +637,11 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property PupilID_YoungCarer_Visible() As Boolean
         Get
             Select Case MyBase.UserCodeCheckVisibility("PupilID_YoungCarer")
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' There is no emptiness test here, unlike the other fields, because False is a
                     ' real answer. With no override the field shows in every view mode.
                     If (Me.ViewMode = XperiosModalities.Detail) Then
@@ -686,11 +686,11 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property PupilID_Contact1ID_Visible() As Boolean
         Get
             Select Case MyBase.UserCodeCheckVisibility("PupilID_Contact1ID")
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     If (Me.ViewMode = XperiosModalities.Detail) Then
                         ' Contact IDs follow the Disability rule. A missing linked pupil or an
                         ' unset contact hides the field in Detail mode.
@@ -733,11 +733,11 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property PupilID_Contact2ID_Visible() As Boolean
         Get
             Select Case MyBase.UserCodeCheckVisibility("PupilID_Contact2ID")
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     If (Me.ViewMode = XperiosModalities.Detail) Then
                         If (Me.PupilID_Contact2ID.HasValue = False) Then
                             Return False
@@ -778,11 +778,11 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property PupilID_Contact1RelationshipType_Visible() As Boolean
         Get
             Select Case MyBase.UserCodeCheckVisibility("PupilID_Contact1RelationshipType")
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     If (Me.ViewMode = XperiosModalities.Detail) Then
                         ' This is hidden in Detail mode when no relationship type is stored,
                         ' whether or not the contact itself shows.
@@ -825,11 +825,11 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property PupilID_Contact2RelationshipType_Visible() As Boolean
         Get
             Select Case MyBase.UserCodeCheckVisibility("PupilID_Contact2RelationshipType")
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     If (Me.ViewMode = XperiosModalities.Detail) Then
                         If (Me.PupilID_Contact2RelationshipType.HasValue = False) Then
                             Return False
@@ -870,11 +870,11 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property PupilID_EducationEstablishment_Visible() As Boolean
         Get
             Select Case MyBase.UserCodeCheckVisibility("PupilID_EducationEstablishment")
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     If (Me.ViewMode = XperiosModalities.Detail) Then
                         ' Nothing and "" both compare equal to "". A blank establishment and a
                         ' missing pupil each hide the field in Detail mode.
@@ -935,11 +935,11 @@ Partial Public Class StudyMemberViewModel
     Public ReadOnly Property PupilID_ContactShareInfoQuestionDate_Visible() As Boolean
         Get
             Select Case MyBase.UserCodeCheckVisibility("PupilID_ContactShareInfoQuestionDate")
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     If (Me.ViewMode = XperiosModalities.Detail) Then
                         ' When the date is missing, Detail mode hides it, and
                         ' PupilID_ContactShareInfoQuestionDate_Formatted is "" as well.

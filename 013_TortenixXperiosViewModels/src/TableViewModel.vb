@@ -61,7 +61,7 @@ Public Class TableViewModel
                     Return True
 
                 Case TortenixCoreEnums.CheckVisibilityEnum.VisibleAsViewMode
-                    If Me.ViewMode <> Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Editing Then
+                    If Me.ViewMode <> Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Editing Then
                         Return True
                     Else
                         Return True
@@ -135,7 +135,7 @@ Public Class TableViewModel
                     Return True
 
                 Case TortenixCoreEnums.CheckVisibilityEnum.VisibleAsViewMode
-                    If Me.ViewMode <> Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Editing Then
+                    If Me.ViewMode <> Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Editing Then
                         Return True
                     Else
                         Return True
@@ -212,7 +212,7 @@ Public Class TableViewModel
                     Return True
 
                 Case TortenixCoreEnums.CheckVisibilityEnum.VisibleAsViewMode
-                    If Me.ViewMode <> Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Editing Then
+                    If Me.ViewMode <> Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Editing Then
                         Return True
                     Else
                         Return True
@@ -290,7 +290,7 @@ Public Class TableViewModel
                     Return True
 
                 Case TortenixCoreEnums.CheckVisibilityEnum.VisibleAsViewMode
-                    If Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Viewing Then
+                    If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Viewing Then
                         ' In Visual Basic, Nothing compares equal to "", so in Viewing mode
                         ' the field is hidden whether the name is empty or missing.
                         If Me.TableName = "" Then
@@ -406,7 +406,7 @@ Public Class TableViewModel
                     Return True
 
                 Case TortenixCoreEnums.CheckVisibilityEnum.VisibleAsViewMode
-                    If Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Viewing Then
+                    If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Viewing Then
                         If Me.TableType = "" Then
                             Return False
                         Else

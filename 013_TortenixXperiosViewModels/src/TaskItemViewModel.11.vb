@@ -58,7 +58,7 @@ Partial Public Class TaskItemViewModel
     Public ReadOnly Property AssignedToContactID_CreatedDate As Date
         Get
             'Set default design mode values
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 ' This is a design-mode placeholder so the designer shows a filled value. VB
                 ' implicit conversion turns the string into a Date.
                 Return "01-Jan-2000"
@@ -149,7 +149,7 @@ Partial Public Class TaskItemViewModel
     Public ReadOnly Property AssignedToContactID_ActiveToDate As Date?
         Get
             'Set default design mode values
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 ' The string becomes a Date? by implicit conversion, as it does for the created
                 ' date.
                 Return "01-Jan-2000"
@@ -234,7 +234,7 @@ Partial Public Class TaskItemViewModel
     Public ReadOnly Property AssignedToContactID_ContactCategory As Integer
         Get
             'Set default design mode values
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 ' Design-mode 0 formats as "None" in the designer.
                 Return 0
             End If
@@ -600,7 +600,7 @@ Partial Public Class TaskItemViewModel
     Public ReadOnly Property AssignedToContactID_Notes As String
         Get
             'Set default design mode values
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "(Notes Value)"
             End If
 
@@ -668,7 +668,7 @@ Partial Public Class TaskItemViewModel
     Public ReadOnly Property AssignedToContactID_ZendevioContactID As Guid?
         Get
             'Set default design mode values
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             End If
 
@@ -734,7 +734,7 @@ Partial Public Class TaskItemViewModel
     Public ReadOnly Property AssignedToContactID_BusinessType As Guid?
         Get
             'Set default design mode values
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             End If
 
@@ -799,7 +799,7 @@ Partial Public Class TaskItemViewModel
     Public ReadOnly Property AssignedToContactID_Longitude As Single
         Get
             'Set default design mode values
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 ' The non-zero design-mode value passes the list-view empty check, so the column
                 ' shows in the designer.
                 Return 1
@@ -886,7 +886,7 @@ Partial Public Class TaskItemViewModel
     Public ReadOnly Property AssignedToContactID_Latitude As Single
         Get
             'Set default design mode values
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return 1
             End If
 
@@ -966,7 +966,7 @@ Partial Public Class TaskItemViewModel
     Public ReadOnly Property AssignedToContactID_BlockAllCommunication As Boolean
         Get
             'Set default design mode values
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return False
             End If
 
@@ -1029,7 +1029,7 @@ Partial Public Class TaskItemViewModel
     Public ReadOnly Property AssignedToContactID_Tags As String
         Get
             'Set default design mode values
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "(Tags Value)"
             End If
 
@@ -1135,7 +1135,7 @@ Partial Public Class TaskItemViewModel
     Public ReadOnly Property AssignedToContactID_AnonymisedDate As Date?
         Get
             'Set default design mode values
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 ' Implicit string-to-Date conversion again, for the designer only.
                 Return "01-Jan-2000"
             End If
@@ -1218,7 +1218,7 @@ Partial Public Class TaskItemViewModel
     Public ReadOnly Property AssignedToContactID_UserArchive As Boolean
         Get
             'Set default design mode values
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return False
             End If
 

@@ -20,7 +20,7 @@ Partial Public Class TaskItemViewModel
         Get
             ' In design mode the getter returns a fixed value before reading the lookup, so the
             ' designer never needs a loaded contact.
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return False
             Else
                 ' When no related contact is loaded, the lookup is Nothing and the flag reads
@@ -79,7 +79,7 @@ Partial Public Class TaskItemViewModel
     <VSEditor("", "RepairerArchive")>
     Public ReadOnly Property RelatesToContactID_RepairerArchive As Boolean
         Get
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return False
             Else
                 ' This reads the same related-contact lookup as PupilArchive, so both flags become
@@ -125,7 +125,7 @@ Partial Public Class TaskItemViewModel
     <VSEditor("", "CustomerArchive")>
     Public ReadOnly Property RelatesToContactID_CustomerArchive As Boolean
         Get
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return False
             Else
                 ' If there is no related contact, CustomerArchive reads False, which cannot be
@@ -173,7 +173,7 @@ Partial Public Class TaskItemViewModel
     <VSEditor("", "AccountNo", MaxLength:=30)>
     Public ReadOnly Property RelatesToContactID_AccountNo As String
         Get
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 ' The placeholder is not empty, so the empty-string test in
                 ' RelatesToContactID_AccountNo_Visible leaves the field shown in the designer.
                 Return "(AccountNo Value)"
@@ -223,7 +223,7 @@ Partial Public Class TaskItemViewModel
     <VSEditor("", "CustomerNo")>
     Public ReadOnly Property RelatesToContactID_CustomerNo As Integer
         Get
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 ' Design mode returns 1 rather than 0, so the zero test in
                 ' RelatesToContactID_CustomerNo_Visible does not treat the design value as empty.
                 Return 1
@@ -279,7 +279,7 @@ Partial Public Class TaskItemViewModel
     <VSEditor("tblSchool", "SchoolArea")>
     Public ReadOnly Property RelatesToContactID_SchoolArea As Guid?
         Get
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 ' The parsed Guid is never Nothing, so the Is Nothing test in the matching
                 ' _Visible property keeps the field shown in the designer.
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
@@ -330,7 +330,7 @@ Partial Public Class TaskItemViewModel
     <VSEditor("tblSchool", "CentreArea")>
     Public ReadOnly Property RelatesToContactID_CentreArea As Guid?
         Get
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
                 Dim FLK As LKContactViewModel = Me.RelatesToContactID_ContactLK
@@ -378,7 +378,7 @@ Partial Public Class TaskItemViewModel
     <VSEditor("tblSchool", "TeacherArea")>
     Public ReadOnly Property RelatesToContactID_TeacherArea As Guid?
         Get
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
                 Dim FLK As LKContactViewModel = Me.RelatesToContactID_ContactLK
@@ -426,7 +426,7 @@ Partial Public Class TaskItemViewModel
     <VSEditor("", "SchoolName", MaxLength:=100)>
     Public ReadOnly Property RelatesToContactID_SchoolName As String
         Get
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "(SchoolName Value)"
             Else
                 Dim FLK As LKContactViewModel = Me.RelatesToContactID_ContactLK
@@ -478,7 +478,7 @@ Partial Public Class TaskItemViewModel
     <VSEditor("tblContact", "ContactName", MaxLength:=100)>
     Public ReadOnly Property CompletedByContactID_ContactName As String
         Get
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "(ContactName Value)"
             Else
                 ' When no completing contact is loaded, every CompletedByContactID_ text field
@@ -530,7 +530,7 @@ Partial Public Class TaskItemViewModel
         Get
             ' Design mode returns False, the same value as the no-contact case, so the designer
             ' shows this flag unticked.
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return False
             Else
                 Dim FLK As LKContactViewModel = Me.CompletedByContactID_ContactLK
@@ -578,7 +578,7 @@ Partial Public Class TaskItemViewModel
     <VSEditor("tblContact", "Title", MaxLength:=10)>
     Public ReadOnly Property CompletedByContactID_Title As String
         Get
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "(Title Value)"
             Else
                 Dim FLK As LKContactViewModel = Me.CompletedByContactID_ContactLK
@@ -626,7 +626,7 @@ Partial Public Class TaskItemViewModel
     <VSEditor("tblContact", "FirstName", MaxLength:=30)>
     Public ReadOnly Property CompletedByContactID_FirstName As String
         Get
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "(FirstName Value)"
             Else
                 Dim FLK As LKContactViewModel = Me.CompletedByContactID_ContactLK
@@ -674,7 +674,7 @@ Partial Public Class TaskItemViewModel
     <VSEditor("tblContact", "MiddleName", MaxLength:=30)>
     Public ReadOnly Property CompletedByContactID_MiddleName As String
         Get
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "(MiddleName Value)"
             Else
                 Dim FLK As LKContactViewModel = Me.CompletedByContactID_ContactLK
@@ -722,7 +722,7 @@ Partial Public Class TaskItemViewModel
     <VSEditor("tblContact", "LastName", MaxLength:=30)>
     Public ReadOnly Property CompletedByContactID_LastName As String
         Get
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "(LastName Value)"
             Else
                 Dim FLK As LKContactViewModel = Me.CompletedByContactID_ContactLK
@@ -768,7 +768,7 @@ Partial Public Class TaskItemViewModel
     <VSEditor("tblContact", "KnownAs", MaxLength:=100)>
     Public ReadOnly Property CompletedByContactID_KnownAs As String
         Get
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "(KnownAs Value)"
             Else
                 Dim FLK As LKContactViewModel = Me.CompletedByContactID_ContactLK
@@ -820,7 +820,7 @@ Partial Public Class TaskItemViewModel
     <VSEditor("tblContact", "Email", MaxLength:=100)>
     Public ReadOnly Property CompletedByContactID_Email As String
         Get
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "(Email Value)"
             Else
                 Dim FLK As LKContactViewModel = Me.CompletedByContactID_ContactLK
@@ -868,7 +868,7 @@ Partial Public Class TaskItemViewModel
     <VSEditor("tblContact", "WorkEmail", MaxLength:=100)>
     Public ReadOnly Property CompletedByContactID_WorkEmail As String
         Get
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "(WorkEmail Value)"
             Else
                 Dim FLK As LKContactViewModel = Me.CompletedByContactID_ContactLK
@@ -918,7 +918,7 @@ Partial Public Class TaskItemViewModel
     <VSEditor("tblContact", "WebSiteURL", MaxLength:=256)>
     Public ReadOnly Property CompletedByContactID_WebSiteURL As String
         Get
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "(WebSiteURL Value)"
             Else
                 Dim FLK As LKContactViewModel = Me.CompletedByContactID_ContactLK
@@ -969,7 +969,7 @@ Partial Public Class TaskItemViewModel
     <VSEditor("tblContact", "LandLine1", MaxLength:=20)>
     Public ReadOnly Property CompletedByContactID_LandLine1 As String
         Get
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "(LandLine1 Value)"
             Else
                 Dim FLK As LKContactViewModel = Me.CompletedByContactID_ContactLK
@@ -1017,7 +1017,7 @@ Partial Public Class TaskItemViewModel
     <VSEditor("tblContact", "LandLine2", MaxLength:=20)>
     Public ReadOnly Property CompletedByContactID_LandLine2 As String
         Get
-            If Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "(LandLine2 Value)"
             Else
                 Dim FLK As LKContactViewModel = Me.CompletedByContactID_ContactLK

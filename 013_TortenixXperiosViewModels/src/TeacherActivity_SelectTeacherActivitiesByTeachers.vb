@@ -75,7 +75,7 @@ Public Class TeacherActivity_SelectTeacherActivitiesByTeacherViewModelCollection
             RaisePropertyChanged("vmList")
 
         End If
-        RefreshCollectionList(TortenixCore.DataEnums.SetCurrentRecordEnum.First)
+        RefreshCollectionList(Tortenix.Xperios.Core.DataEnums.SetCurrentRecordEnum.First)
     End Function
 
 End Class

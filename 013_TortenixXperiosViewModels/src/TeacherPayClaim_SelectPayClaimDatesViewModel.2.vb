@@ -20,7 +20,7 @@ Partial Public Class TeacherPayClaim_SelectPayClaimDatesViewModel
         Get
             ' Design mode returns a sample value of 1. Without an item model the getter falls
             ' through and returns Nothing.
-            If Core.ViewModels.Bootstrapper.IsDesignMode = True Then Return 1
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode = True Then Return 1
             If ItemModel Is Nothing = False Then
                 If ItemModel.Duration Is Nothing = False Then
                     Return ItemModel.Duration
@@ -159,7 +159,7 @@ Partial Public Class TeacherPayClaim_SelectPayClaimDatesViewModel
     Public Property LessonIncome As Nullable(Of Decimal)
         Get
             ' As for Duration, design mode gives 1 and a missing item model gives Nothing.
-            If Core.ViewModels.Bootstrapper.IsDesignMode = True Then Return 1
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode = True Then Return 1
             If ItemModel Is Nothing = False Then
                 If ItemModel.LessonIncome Is Nothing = False Then
                     Return ItemModel.LessonIncome
@@ -294,7 +294,7 @@ Partial Public Class TeacherPayClaim_SelectPayClaimDatesViewModel
         Get
             ' This has the same design-mode sample of 1 and Nothing fallback as the other
             ' nullable amounts.
-            If Core.ViewModels.Bootstrapper.IsDesignMode = True Then Return 1
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode = True Then Return 1
             If ItemModel Is Nothing = False Then
                 If ItemModel.PayAmount Is Nothing = False Then
                     Return ItemModel.PayAmount
@@ -424,7 +424,7 @@ Partial Public Class TeacherPayClaim_SelectPayClaimDatesViewModel
         Get
             ' Unlike the other fields this date has no _IsChecked property, because it always
             ' holds a date. Design mode returns a fixed sample date.
-            If Core.ViewModels.Bootstrapper.IsDesignMode = True Then Return CDate("01-Jan-2000")
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode = True Then Return CDate("01-Jan-2000")
             If ItemModel Is Nothing = False Then
                 ' This date is not nullable, so without an item model the getter falls through
                 ' and returns Date.MinValue.
@@ -530,7 +530,7 @@ Partial Public Class TeacherPayClaim_SelectPayClaimDatesViewModel
         Get
             ' Design mode gives a fixed sample date, and without an item model the getter
             ' returns Nothing.
-            If Core.ViewModels.Bootstrapper.IsDesignMode = True Then Return CDate("01-Jan-2000")
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode = True Then Return CDate("01-Jan-2000")
             If ItemModel Is Nothing = False Then
                 If ItemModel.PayClaimProcessed Is Nothing = False Then
                     Return ItemModel.PayClaimProcessed
@@ -669,7 +669,7 @@ Partial Public Class TeacherPayClaim_SelectPayClaimDatesViewModel
     <VSEditor("", "TravelAmount")>
     Public Property TravelAmount As Nullable(Of Decimal)
         Get
-            If Core.ViewModels.Bootstrapper.IsDesignMode = True Then Return 1
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode = True Then Return 1
             If ItemModel Is Nothing = False Then
                 If ItemModel.TravelAmount Is Nothing = False Then
                     Return ItemModel.TravelAmount
@@ -795,7 +795,7 @@ Partial Public Class TeacherPayClaim_SelectPayClaimDatesViewModel
     <VSEditor("", "TravelDistance")>
     Public Property TravelDistance As Nullable(Of Decimal)
         Get
-            If Core.ViewModels.Bootstrapper.IsDesignMode = True Then Return 1
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode = True Then Return 1
             If ItemModel Is Nothing = False Then
                 If ItemModel.TravelDistance Is Nothing = False Then
                     Return ItemModel.TravelDistance

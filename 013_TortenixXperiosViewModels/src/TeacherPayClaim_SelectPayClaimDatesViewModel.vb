@@ -66,7 +66,7 @@ Partial Public Class TeacherPayClaim_SelectPayClaimDatesViewModel
         MyBase.New()
         ' In design mode no parent collection is stored and nothing is added to a list, so
         ' ParentCollection and the parent references return Nothing.
-        If Core.ViewModels.Bootstrapper.IsDesignMode = False Then
+        If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode = False Then
             Me.ParentListCollection = ParentCollection
             Me.Attached = Attach
             ' A detached instance stays out of VmList, and its setters then never flag the

@@ -85,7 +85,7 @@ Public Class TranslationLanguage_SelectByTranslationDscViewModelCollection
 
         End If
         'Refresh the collection list
-        RefreshCollectionList(Tortenix.Core.DataEnums.SetCurrentRecordEnum.First)
+        RefreshCollectionList(Tortenix.Xperios.Core.DataEnums.SetCurrentRecordEnum.First)
     End Function
 #End Region
 

@@ -82,7 +82,7 @@ Partial Public Class TuitionApplicantViewModel
                     ' Only display mode hides a zero Duration. Every other view mode shows the
                     ' field even at 0.
                     Select Case ViewMode
-                        Case Xperios.Client.TortenixCoreEnums.ViewMode_Enum.DisplayMode
+                        Case TortenixCoreEnums.ViewMode_Enum.DisplayMode
                             If ActivityRate_Duration = 0 Then Return False
                         Case Else
                     End Select
@@ -184,7 +184,7 @@ Partial Public Class TuitionApplicantViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Xperios.Client.TortenixCoreEnums.ViewMode_Enum.DisplayMode
+                        Case TortenixCoreEnums.ViewMode_Enum.DisplayMode
                             ' This is exact equality on a Single. Any non-zero value, however
                             ' small, keeps the field visible in display mode.
                             If ActivityRate_ContactTimeEquiv = 0 Then Return False
@@ -233,7 +233,7 @@ Partial Public Class TuitionApplicantViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Xperios.Client.TortenixCoreEnums.ViewMode_Enum.DisplayMode
+                        Case TortenixCoreEnums.ViewMode_Enum.DisplayMode
                             ' This is an Integer comparison. A pupil count of 0 hides the field in
                             ' display mode, while any positive or negative count shows it.
                             If ActivityRate_ContactTimeBand1Pupils = 0 Then Return False
@@ -286,7 +286,7 @@ Partial Public Class TuitionApplicantViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Xperios.Client.TortenixCoreEnums.ViewMode_Enum.DisplayMode
+                        Case TortenixCoreEnums.ViewMode_Enum.DisplayMode
                             ' Band 1 and Band 2 durations are checked independently. A zero Band 1
                             ' does not hide Band 2, and the reverse is also true.
                             If ActivityRate_ContactTimeBand1Duration = 0 Then Return False
@@ -339,7 +339,7 @@ Partial Public Class TuitionApplicantViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Xperios.Client.TortenixCoreEnums.ViewMode_Enum.DisplayMode
+                        Case TortenixCoreEnums.ViewMode_Enum.DisplayMode
                             If ActivityRate_ContactTimeBand2Duration = 0 Then Return False
                         Case Else
                     End Select
@@ -465,7 +465,7 @@ Partial Public Class TuitionApplicantViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Xperios.Client.TortenixCoreEnums.ViewMode_Enum.DisplayMode
+                        Case TortenixCoreEnums.ViewMode_Enum.DisplayMode
                             ' VB's "=" treats a Nothing string as equal to "", so in display mode
                             ' this hides the field both when the code is empty and when
                             ' ActivityRate_ActivityRateLK is Nothing, because the ?. then yields
@@ -738,7 +738,7 @@ Partial Public Class TuitionApplicantViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Xperios.Client.TortenixCoreEnums.ViewMode_Enum.DisplayMode
+                        Case TortenixCoreEnums.ViewMode_Enum.DisplayMode
                             ' This is exact equality on a Single, so only a true zero hides the
                             ' field. A value such as 0.00001 stays visible and formats as "0.00
                             ' %".
@@ -793,7 +793,7 @@ Partial Public Class TuitionApplicantViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Xperios.Client.TortenixCoreEnums.ViewMode_Enum.DisplayMode
+                        Case TortenixCoreEnums.ViewMode_Enum.DisplayMode
                             ' Exact zero hides the field in display mode. Each discount is checked
                             ' independently of the others.
                             If ActivityRate_DiscountIfPupilInDirectSchoolTuition = 0 Then Return False
@@ -847,7 +847,7 @@ Partial Public Class TuitionApplicantViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Xperios.Client.TortenixCoreEnums.ViewMode_Enum.DisplayMode
+                        Case TortenixCoreEnums.ViewMode_Enum.DisplayMode
                             If ActivityRate_DiscountIfPupilInIndirectSchoolTuition = 0 Then Return False
                         Case Else
                     End Select
@@ -899,7 +899,7 @@ Partial Public Class TuitionApplicantViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Xperios.Client.TortenixCoreEnums.ViewMode_Enum.DisplayMode
+                        Case TortenixCoreEnums.ViewMode_Enum.DisplayMode
                             If ActivityRate_DiscountIfPupilInGroup = 0 Then Return False
                         Case Else
                     End Select
@@ -971,7 +971,7 @@ Partial Public Class TuitionApplicantViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Xperios.Client.TortenixCoreEnums.ViewMode_Enum.DisplayMode
+                        Case TortenixCoreEnums.ViewMode_Enum.DisplayMode
                             ' As with FreePeriods, Nothing and "" both hide the field in display
                             ' mode. Any other code, including one that is neither "D" nor "S",
                             ' keeps it visible even though its formatted text is blank.

@@ -27,13 +27,13 @@ Partial Public Class TuitionApplicantViewModel
     Public ReadOnly Property ActivityRate_ActivityRateChargeBasis_ProvisionRate_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("ActivityRate_ActivityRateChargeBasis_ProvisionRate")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckVisibilityDefault
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckVisibilityDefault
                     Return Nothing
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckVisibilityTrue
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckVisibilityTrue
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckVisibilityFalse
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckVisibilityFalse
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckVisibilityCheckValue
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.CheckVisibilityCheckValue
                     Return True
             End Select
             Return False

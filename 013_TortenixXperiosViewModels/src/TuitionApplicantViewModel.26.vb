@@ -42,7 +42,7 @@ Partial Public Class TuitionApplicantViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Tortenix.TortenixCoreEnums.ViewModeEnum.List
+                        Case TortenixCoreEnums.ViewModeEnum.List
                             If Me.ProspectusItem_ToSchoolYear = Nothing Then
                                 Return False
                             Else
@@ -101,7 +101,7 @@ Partial Public Class TuitionApplicantViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Tortenix.TortenixCoreEnums.ViewModeEnum.List
+                        Case TortenixCoreEnums.ViewModeEnum.List
                             ' Only an empty teacher ID is hidden, and only in List mode. Create,
                             ' Update and every other mode show it.
                             If Me.ProspectusItem_TeacherID Is Nothing Then
@@ -152,7 +152,7 @@ Partial Public Class TuitionApplicantViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Tortenix.TortenixCoreEnums.ViewModeEnum.List
+                        Case TortenixCoreEnums.ViewModeEnum.List
                             ' Same rule as the teacher: an empty activity is hidden in List mode
                             ' and shown everywhere else.
                             If Me.ProspectusItem_Activity Is Nothing Then
@@ -202,7 +202,7 @@ Partial Public Class TuitionApplicantViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Tortenix.TortenixCoreEnums.ViewModeEnum.List
+                        Case TortenixCoreEnums.ViewModeEnum.List
                             ' Same rule as the teacher: an empty resource group is hidden in List
                             ' mode and shown everywhere else.
                             If Me.ProspectusItem_ResourceGroup Is Nothing Then
@@ -252,7 +252,7 @@ Partial Public Class TuitionApplicantViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Tortenix.TortenixCoreEnums.ViewModeEnum.List
+                        Case TortenixCoreEnums.ViewModeEnum.List
                             ' An empty rate is hidden in List mode only, so a list shows only the
                             ' rates an item actually has.
                             If Me.ProspectusItem_ActivityRate1 Is Nothing Then
@@ -302,7 +302,7 @@ Partial Public Class TuitionApplicantViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Tortenix.TortenixCoreEnums.ViewModeEnum.List
+                        Case TortenixCoreEnums.ViewModeEnum.List
                             ' Same rule as rate 1.
                             If Me.ProspectusItem_ActivityRate2 Is Nothing Then
                                 Return False
@@ -351,7 +351,7 @@ Partial Public Class TuitionApplicantViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Tortenix.TortenixCoreEnums.ViewModeEnum.List
+                        Case TortenixCoreEnums.ViewModeEnum.List
                             ' Same rule as rate 1.
                             If Me.ProspectusItem_ActivityRate3 Is Nothing Then
                                 Return False
@@ -400,7 +400,7 @@ Partial Public Class TuitionApplicantViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Tortenix.TortenixCoreEnums.ViewModeEnum.List
+                        Case TortenixCoreEnums.ViewModeEnum.List
                             ' Same rule as rate 1.
                             If Me.ProspectusItem_ActivityRate4 Is Nothing Then
                                 Return False

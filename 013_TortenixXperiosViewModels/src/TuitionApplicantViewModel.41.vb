@@ -17,7 +17,7 @@ Partial Public Class TuitionApplicantViewModel
             ' becomes the label. Only a False result falls back to the translated string for key
             ' "ChangeRequestInfo", with "Change Request Info" as the default text.
             If UserGetLabelDsc("ProgressedFrom_ChangeRequestInfo", removeme) = False Then
-                Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ChangeRequestInfo", "Change Request Info")
+                Return XperiosLanguage.GetLanguageString("ChangeRequestInfo", "Change Request Info")
             Else
                 Return removeme
             End If
@@ -29,15 +29,15 @@ Partial Public Class TuitionApplicantViewModel
             ' An explicit Hide or Show from UserCodeCheckVisibility always wins. Only Notspecified
             ' falls through to the built-in rule below.
             Select Case Me.UserCodeCheckVisibility("ProgressedFrom_ChangeRequestInfo")
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' The built-in rule only hides a field in Library view mode, and only when its
                     ' value is empty. In every other view mode a Notspecified field is shown even
                     ' with no value.
-                    If Me.ViewMode = Tortenix.Xperios.TortenixCoreEnums.SystemViewModeEnum.Library Then
+                    If Me.ViewMode = TortenixCoreEnums.SystemViewModeEnum.Library Then
                         ' = "" is True both for Nothing and for an empty string, so either one
                         ' hides the field in Library mode.
                         If ProgressedFrom_ChangeRequestInfo = "" Then
@@ -76,7 +76,7 @@ Partial Public Class TuitionApplicantViewModel
         Get
             Dim removeme As String = ""
             If UserGetLabelDsc("ProgressedFrom_TransferedTo", removeme) = False Then
-                Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("TransferedTo", "Transfered To")
+                Return XperiosLanguage.GetLanguageString("TransferedTo", "Transfered To")
             Else
                 Return removeme
             End If
@@ -86,12 +86,12 @@ Partial Public Class TuitionApplicantViewModel
     Public ReadOnly Property ProgressedFrom_TransferedTo_Visible As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("ProgressedFrom_TransferedTo")
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Tortenix.Xperios.TortenixCoreEnums.SystemViewModeEnum.Library Then
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                    If Me.ViewMode = TortenixCoreEnums.SystemViewModeEnum.Library Then
                         ' Is Nothing covers two cases: a null TransferedTo column and no linked
                         ' record at all. The value property returns Nothing for both.
                         If Me.ProgressedFrom_TransferedTo Is Nothing Then Return False
@@ -119,7 +119,7 @@ Partial Public Class TuitionApplicantViewModel
         Get
             Dim removeme As String = ""
             If UserGetLabelDsc("ProgressedFrom_TransferedFrom", removeme) = False Then
-                Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("TransferedFrom", "Transfered From")
+                Return XperiosLanguage.GetLanguageString("TransferedFrom", "Transfered From")
             Else
                 Return removeme
             End If
@@ -129,12 +129,12 @@ Partial Public Class TuitionApplicantViewModel
     Public ReadOnly Property ProgressedFrom_TransferedFrom_Visible As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("ProgressedFrom_TransferedFrom")
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Tortenix.Xperios.TortenixCoreEnums.SystemViewModeEnum.Library Then
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                    If Me.ViewMode = TortenixCoreEnums.SystemViewModeEnum.Library Then
                         If Me.ProgressedFrom_TransferedFrom Is Nothing Then Return False
                     End If
                     Return True
@@ -160,7 +160,7 @@ Partial Public Class TuitionApplicantViewModel
         Get
             Dim removeme As String = ""
             If UserGetLabelDsc("ProgressedFrom_AcademicYear", removeme) = False Then
-                Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("AcademicYear", "Academic Year")
+                Return XperiosLanguage.GetLanguageString("AcademicYear", "Academic Year")
             Else
                 Return removeme
             End If
@@ -170,12 +170,12 @@ Partial Public Class TuitionApplicantViewModel
     Public ReadOnly Property ProgressedFrom_AcademicYear_Visible As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("ProgressedFrom_AcademicYear")
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Tortenix.Xperios.TortenixCoreEnums.SystemViewModeEnum.Library Then
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                    If Me.ViewMode = TortenixCoreEnums.SystemViewModeEnum.Library Then
                         If Me.ProgressedFrom_AcademicYear Is Nothing Then Return False
                     End If
                     Return True
@@ -232,7 +232,7 @@ Partial Public Class TuitionApplicantViewModel
         Get
             Dim removeme As String = ""
             If UserGetLabelDsc("ProgressedFrom_AcceptedDate", removeme) = False Then
-                Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("AcceptedDate", "Accepted Date")
+                Return XperiosLanguage.GetLanguageString("AcceptedDate", "Accepted Date")
             Else
                 Return removeme
             End If
@@ -242,12 +242,12 @@ Partial Public Class TuitionApplicantViewModel
     Public ReadOnly Property ProgressedFrom_AcceptedDate_Visible As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("ProgressedFrom_AcceptedDate")
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Tortenix.Xperios.TortenixCoreEnums.SystemViewModeEnum.Library Then
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                    If Me.ViewMode = TortenixCoreEnums.SystemViewModeEnum.Library Then
                         ' Tests the raw date rather than the formatted text, so a date that
                         ' UserGetFormattedValue renders as blank still keeps the field visible.
                         If Me.ProgressedFrom_AcceptedDate Is Nothing Then Return False
@@ -275,7 +275,7 @@ Partial Public Class TuitionApplicantViewModel
         Get
             Dim removeme As String = ""
             If UserGetLabelDsc("ProgressedFrom_ProgressedTo", removeme) = False Then
-                Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ProgressedTo", "Progressed To")
+                Return XperiosLanguage.GetLanguageString("ProgressedTo", "Progressed To")
             Else
                 Return removeme
             End If
@@ -285,12 +285,12 @@ Partial Public Class TuitionApplicantViewModel
     Public ReadOnly Property ProgressedFrom_ProgressedTo_Visible As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("ProgressedFrom_ProgressedTo")
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Tortenix.Xperios.TortenixCoreEnums.SystemViewModeEnum.Library Then
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                    If Me.ViewMode = TortenixCoreEnums.SystemViewModeEnum.Library Then
                         If Me.ProgressedFrom_ProgressedTo Is Nothing Then Return False
                     End If
                     Return True
@@ -316,7 +316,7 @@ Partial Public Class TuitionApplicantViewModel
         Get
             Dim removeme As String = ""
             If UserGetLabelDsc("ProgressedFrom_ProgressedFrom", removeme) = False Then
-                Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ProgressedFrom", "Progressed From")
+                Return XperiosLanguage.GetLanguageString("ProgressedFrom", "Progressed From")
             Else
                 Return removeme
             End If
@@ -326,12 +326,12 @@ Partial Public Class TuitionApplicantViewModel
     Public ReadOnly Property ProgressedFrom_ProgressedFrom_Visible As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("ProgressedFrom_ProgressedFrom")
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Tortenix.Xperios.TortenixCoreEnums.SystemViewModeEnum.Library Then
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                    If Me.ViewMode = TortenixCoreEnums.SystemViewModeEnum.Library Then
                         If Me.ProgressedFrom_ProgressedFrom Is Nothing Then Return False
                     End If
                     Return True
@@ -379,7 +379,7 @@ Partial Public Class TuitionApplicantViewModel
         Get
             Dim removeme As String = ""
             If UserGetLabelDsc("ProgressedFrom_ProgressedNotification", removeme) = False Then
-                Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("ProgressedNotification", "Progressed Notification")
+                Return XperiosLanguage.GetLanguageString("ProgressedNotification", "Progressed Notification")
             Else
                 Return removeme
             End If
@@ -389,12 +389,12 @@ Partial Public Class TuitionApplicantViewModel
     Public ReadOnly Property ProgressedFrom_ProgressedNotification_Visible As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("ProgressedFrom_ProgressedNotification")
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Tortenix.Xperios.TortenixCoreEnums.SystemViewModeEnum.Library Then
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                    If Me.ViewMode = TortenixCoreEnums.SystemViewModeEnum.Library Then
                         If Me.ProgressedFrom_ProgressedNotification Is Nothing Then Return False
                     End If
                     Return True
@@ -425,7 +425,7 @@ Partial Public Class TuitionApplicantViewModel
         Get
             Dim removeme As String = ""
             If UserGetLabelDsc("ProgressedFrom_Term1InvoiceLineID", removeme) = False Then
-                Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("Term1InvoiceLineID", "Term 1 Invoice Line ID")
+                Return XperiosLanguage.GetLanguageString("Term1InvoiceLineID", "Term 1 Invoice Line ID")
             Else
                 Return removeme
             End If
@@ -435,12 +435,12 @@ Partial Public Class TuitionApplicantViewModel
     Public ReadOnly Property ProgressedFrom_Term1InvoiceLineID_Visible As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("ProgressedFrom_Term1InvoiceLineID")
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Tortenix.Xperios.TortenixCoreEnums.SystemViewModeEnum.Library Then
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                    If Me.ViewMode = TortenixCoreEnums.SystemViewModeEnum.Library Then
                         ' In Library mode the term line is hidden when the earlier application has
                         ' no invoice line for this term, or when there is no linked record.
                         If Me.ProgressedFrom_Term1InvoiceLineID Is Nothing Then Return False
@@ -468,7 +468,7 @@ Partial Public Class TuitionApplicantViewModel
         Get
             Dim removeme As String = ""
             If UserGetLabelDsc("ProgressedFrom_Term2InvoiceLineID", removeme) = False Then
-                Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("Term2InvoiceLineID", "Term 2 Invoice Line ID")
+                Return XperiosLanguage.GetLanguageString("Term2InvoiceLineID", "Term 2 Invoice Line ID")
             Else
                 Return removeme
             End If
@@ -478,12 +478,12 @@ Partial Public Class TuitionApplicantViewModel
     Public ReadOnly Property ProgressedFrom_Term2InvoiceLineID_Visible As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("ProgressedFrom_Term2InvoiceLineID")
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Tortenix.Xperios.TortenixCoreEnums.SystemViewModeEnum.Library Then
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                    If Me.ViewMode = TortenixCoreEnums.SystemViewModeEnum.Library Then
                         If Me.ProgressedFrom_Term2InvoiceLineID Is Nothing Then Return False
                     End If
                     Return True
@@ -509,7 +509,7 @@ Partial Public Class TuitionApplicantViewModel
         Get
             Dim removeme As String = ""
             If UserGetLabelDsc("ProgressedFrom_Term3InvoiceLineID", removeme) = False Then
-                Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("Term3InvoiceLineID", "Term 3 Invoice Line ID")
+                Return XperiosLanguage.GetLanguageString("Term3InvoiceLineID", "Term 3 Invoice Line ID")
             Else
                 Return removeme
             End If
@@ -519,12 +519,12 @@ Partial Public Class TuitionApplicantViewModel
     Public ReadOnly Property ProgressedFrom_Term3InvoiceLineID_Visible As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("ProgressedFrom_Term3InvoiceLineID")
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Tortenix.Xperios.TortenixCoreEnums.SystemViewModeEnum.Library Then
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                    If Me.ViewMode = TortenixCoreEnums.SystemViewModeEnum.Library Then
                         If Me.ProgressedFrom_Term3InvoiceLineID Is Nothing Then Return False
                     End If
                     Return True
@@ -550,7 +550,7 @@ Partial Public Class TuitionApplicantViewModel
         Get
             Dim removeme As String = ""
             If UserGetLabelDsc("ProgressedFrom_Term4InvoiceLineID", removeme) = False Then
-                Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("Term4InvoiceLineID", "Term 4 Invoice Line ID")
+                Return XperiosLanguage.GetLanguageString("Term4InvoiceLineID", "Term 4 Invoice Line ID")
             Else
                 Return removeme
             End If
@@ -560,12 +560,12 @@ Partial Public Class TuitionApplicantViewModel
     Public ReadOnly Property ProgressedFrom_Term4InvoiceLineID_Visible As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("ProgressedFrom_Term4InvoiceLineID")
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Tortenix.Xperios.TortenixCoreEnums.SystemViewModeEnum.Library Then
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                    If Me.ViewMode = TortenixCoreEnums.SystemViewModeEnum.Library Then
                         If Me.ProgressedFrom_Term4InvoiceLineID Is Nothing Then Return False
                     End If
                     Return True
@@ -591,7 +591,7 @@ Partial Public Class TuitionApplicantViewModel
         Get
             Dim removeme As String = ""
             If UserGetLabelDsc("ProgressedFrom_Term5InvoiceLineID", removeme) = False Then
-                Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("Term5InvoiceLineID", "Term 5 Invoice Line ID")
+                Return XperiosLanguage.GetLanguageString("Term5InvoiceLineID", "Term 5 Invoice Line ID")
             Else
                 Return removeme
             End If
@@ -601,12 +601,12 @@ Partial Public Class TuitionApplicantViewModel
     Public ReadOnly Property ProgressedFrom_Term5InvoiceLineID_Visible As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("ProgressedFrom_Term5InvoiceLineID")
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Tortenix.Xperios.TortenixCoreEnums.SystemViewModeEnum.Library Then
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                    If Me.ViewMode = TortenixCoreEnums.SystemViewModeEnum.Library Then
                         If Me.ProgressedFrom_Term5InvoiceLineID Is Nothing Then Return False
                     End If
                     Return True
@@ -632,7 +632,7 @@ Partial Public Class TuitionApplicantViewModel
         Get
             Dim removeme As String = ""
             If UserGetLabelDsc("ProgressedFrom_Term6InvoiceLineID", removeme) = False Then
-                Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("Term6InvoiceLineID", "Term 6 Invoice Line ID")
+                Return XperiosLanguage.GetLanguageString("Term6InvoiceLineID", "Term 6 Invoice Line ID")
             Else
                 Return removeme
             End If
@@ -642,12 +642,12 @@ Partial Public Class TuitionApplicantViewModel
     Public ReadOnly Property ProgressedFrom_Term6InvoiceLineID_Visible As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("ProgressedFrom_Term6InvoiceLineID")
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Tortenix.Xperios.TortenixCoreEnums.SystemViewModeEnum.Library Then
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                    If Me.ViewMode = TortenixCoreEnums.SystemViewModeEnum.Library Then
                         If Me.ProgressedFrom_Term6InvoiceLineID Is Nothing Then Return False
                     End If
                     Return True
@@ -681,7 +681,7 @@ Partial Public Class TuitionApplicantViewModel
         Get
             Dim removeme As String = ""
             If UserGetLabelDsc("ProgressedFrom_PupilSchoolClass", removeme) = False Then
-                Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("PupilSchoolClass", "Pupil School Class")
+                Return XperiosLanguage.GetLanguageString("PupilSchoolClass", "Pupil School Class")
             Else
                 Return removeme
             End If
@@ -691,12 +691,12 @@ Partial Public Class TuitionApplicantViewModel
     Public ReadOnly Property ProgressedFrom_PupilSchoolClass_Visible As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("ProgressedFrom_PupilSchoolClass")
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Tortenix.Xperios.TortenixCoreEnums.SystemViewModeEnum.Library Then
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                    If Me.ViewMode = TortenixCoreEnums.SystemViewModeEnum.Library Then
                         ' In Visual Basic, comparing a String to "" with = is also True when the
                         ' String is Nothing. This one test therefore hides the field both when the
                         ' linked record is missing and when the class text is empty.
@@ -726,7 +726,7 @@ Partial Public Class TuitionApplicantViewModel
             Dim removeme As String = ""
             If UserGetLabelDsc("ProgressedFrom_Gender", removeme) = False Then
                 ' For gender, the translation key and the default text are the same word.
-                Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("Gender", "Gender")
+                Return XperiosLanguage.GetLanguageString("Gender", "Gender")
             Else
                 Return removeme
             End If
@@ -736,12 +736,12 @@ Partial Public Class TuitionApplicantViewModel
     Public ReadOnly Property ProgressedFrom_Gender_Visible As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("ProgressedFrom_Gender")
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Tortenix.Xperios.TortenixCoreEnums.SystemViewModeEnum.Library Then
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                    If Me.ViewMode = TortenixCoreEnums.SystemViewModeEnum.Library Then
                         If Me.ProgressedFrom_Gender Is Nothing Then Return False
                     End If
                     Return True
@@ -767,7 +767,7 @@ Partial Public Class TuitionApplicantViewModel
         Get
             Dim removeme As String = ""
             If UserGetLabelDsc("ProgressedFrom_PupilSchoolYear", removeme) = False Then
-                Return Tortenix.Xperios.Core.XperiosLanguage.GetLanguageString("PupilSchoolYear", "Pupil School Year")
+                Return XperiosLanguage.GetLanguageString("PupilSchoolYear", "Pupil School Year")
             Else
                 Return removeme
             End If
@@ -777,12 +777,12 @@ Partial Public Class TuitionApplicantViewModel
     Public ReadOnly Property ProgressedFrom_PupilSchoolYear_Visible As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("ProgressedFrom_PupilSchoolYear")
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Tortenix.Xperios.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Tortenix.Xperios.TortenixCoreEnums.SystemViewModeEnum.Library Then
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                    If Me.ViewMode = TortenixCoreEnums.SystemViewModeEnum.Library Then
                         ' As with the class, = "" is True for Nothing as well as for empty text,
                         ' so a missing linked record and a blank year are treated the same.
                         If Me.ProgressedFrom_PupilSchoolYear = "" Then Return False

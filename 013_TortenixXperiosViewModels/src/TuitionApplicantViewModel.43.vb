@@ -55,7 +55,7 @@ Partial Public Class TuitionApplicantViewModel
             ' Design mode is checked before the linked record is read, so the designer gets a
             ' sample even though no record is loaded. The sample 1 is non-zero, so the
             ' Details-mode test at 98 shows the control at design time.
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return 1
             End If
 
@@ -137,7 +137,7 @@ Partial Public Class TuitionApplicantViewModel
         Get
             ' The sample 1.0 is non-zero, so the visibility test at 181 shows the control, and the
             ' formatter at 140 renders it as "1".
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return 1.0F
             End If
 
@@ -232,7 +232,7 @@ Partial Public Class TuitionApplicantViewModel
         Get
             ' The sample False is non-null, although this field's visibility rule ignores the
             ' value.
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return False
             End If
 
@@ -297,7 +297,7 @@ Partial Public Class TuitionApplicantViewModel
     Public ReadOnly Property ProgressedFrom_ContactTimeBand1Pupils As Integer?
         Get
             ' The non-zero sample keeps the control visible in the designer under the test at 310.
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return 1
             End If
 
@@ -368,7 +368,7 @@ Partial Public Class TuitionApplicantViewModel
     Public ReadOnly Property ProgressedFrom_ContactTimeBand1Duration As Single?
         Get
             ' The sample 1.0 passes the zero test at 393, so the control shows at design time.
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return 1.0F
             End If
 
@@ -456,7 +456,7 @@ Partial Public Class TuitionApplicantViewModel
     Public ReadOnly Property ProgressedFrom_ContactTimeBand2Duration As Single?
         Get
             ' The sample 1.0 passes the zero test at 476, so the control shows at design time.
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return 1.0F
             End If
 
@@ -544,7 +544,7 @@ Partial Public Class TuitionApplicantViewModel
     Public ReadOnly Property ProgressedFrom_ActivityDsc As String
         Get
             ' The sample text is non-empty, so the test at 542 shows the label in the designer.
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "(ActivityDsc Value)"
             End If
 
@@ -618,7 +618,7 @@ Partial Public Class TuitionApplicantViewModel
         Get
             ' The sample is a non-null Guid, so the Is Nothing test at 610 shows the control in
             ' the designer.
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return New Guid("00000000-0000-0000-0000-000000000000")
             End If
 
@@ -689,7 +689,7 @@ Partial Public Class TuitionApplicantViewModel
     <VSEditor("", "RequestedArea")>
     Public ReadOnly Property ProgressedFrom_RequestedArea As Guid?
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return New Guid("00000000-0000-0000-0000-000000000000")
             End If
 
@@ -765,7 +765,7 @@ Partial Public Class TuitionApplicantViewModel
     Public ReadOnly Property TransferedFrom_PupilID As Guid?
         Get
             ' The sample is non-null, so the test at 750 shows the control at design time.
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return New Guid("00000000-0000-0000-0000-000000000000")
             End If
 
@@ -834,7 +834,7 @@ Partial Public Class TuitionApplicantViewModel
     <VSEditor("tblTuitionApplicant", "Booker")>
     Public ReadOnly Property TransferedFrom_Booker As Guid?
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return New Guid("00000000-0000-0000-0000-000000000000")
             End If
 
@@ -903,7 +903,7 @@ Partial Public Class TuitionApplicantViewModel
     <VSEditor("tblTuitionApplicant", "ServiceType")>
     Public ReadOnly Property TransferedFrom_ServiceType As Guid
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return New Guid("00000000-0000-0000-0000-000000000000")
             End If
 
@@ -968,7 +968,7 @@ Partial Public Class TuitionApplicantViewModel
     <VSEditor("tblTuitionApplicant", "VenueContactID")>
     Public ReadOnly Property TransferedFrom_VenueContactID As Guid
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return New Guid("00000000-0000-0000-0000-000000000000")
             End If
 
@@ -1032,7 +1032,7 @@ Partial Public Class TuitionApplicantViewModel
     <VSEditor("tblTuitionApplicant", "Debtor")>
     Public ReadOnly Property TransferedFrom_Debtor As Guid?
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return New Guid("00000000-0000-0000-0000-000000000000")
             End If
 
@@ -1101,7 +1101,7 @@ Partial Public Class TuitionApplicantViewModel
     <VSEditor("tblTuitionApplicant", "ActivityPlan")>
     Public ReadOnly Property TransferedFrom_ActivityPlan As Guid?
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return New Guid("00000000-0000-0000-0000-000000000000")
             End If
 
@@ -1172,7 +1172,7 @@ Partial Public Class TuitionApplicantViewModel
         Get
             ' The sample date is later than Date.MinValue, so the test at 1158 shows the control
             ' at design time and the formatter at 1117 has a real date to render.
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return CDate("01-Jan-2000")
             End If
 
@@ -1265,7 +1265,7 @@ Partial Public Class TuitionApplicantViewModel
         Get
             ' The sample is returned before the transfer-source record is read, so it appears even
             ' with no record loaded.
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "(ApplicationRef Value)"
             End If
 

@@ -81,7 +81,7 @@ Partial Public Class TuitionApplicantViewModel
       ' In VB a Nothing string compares equal to "". A missing user tooltip and an empty one
       ' therefore both fall back to the language string.
       If tts = "" Then
-        tts = Core.XperiosLanguage.GetLanguageString("Status_ToolTip", "Enter Status")
+        tts = XperiosLanguage.GetLanguageString("Status_ToolTip", "Enter Status")
       End If
       Return tts
     End Get
@@ -214,7 +214,7 @@ Partial Public Class TuitionApplicantViewModel
     Get
       Dim tts = UserDefinedToolTip("Subject")
       If tts = "" Then
-        tts = Core.XperiosLanguage.GetLanguageString("Subject_ToolTip", "Enter Subject")
+        tts = XperiosLanguage.GetLanguageString("Subject_ToolTip", "Enter Subject")
       End If
       Return tts
     End Get
@@ -282,7 +282,7 @@ Partial Public Class TuitionApplicantViewModel
     Get
       Dim tts = UserDefinedToolTip("Subsidy")
       If tts = "" Then
-        tts = Core.XperiosLanguage.GetLanguageString("Subsidy_ToolTip", "Enter Subsidy")
+        tts = XperiosLanguage.GetLanguageString("Subsidy_ToolTip", "Enter Subsidy")
       End If
       Return tts
     End Get
@@ -345,7 +345,7 @@ Partial Public Class TuitionApplicantViewModel
     Get
       Dim tts = UserDefinedToolTip("Tags")
       If tts = "" Then
-        tts = Core.XperiosLanguage.GetLanguageString("Tags_ToolTip", "Enter Tags")
+        tts = XperiosLanguage.GetLanguageString("Tags_ToolTip", "Enter Tags")
       End If
       Return tts
     End Get
@@ -412,7 +412,7 @@ Partial Public Class TuitionApplicantViewModel
     Get
       Dim tts = UserDefinedToolTip("TeacherID")
       If tts = "" Then
-        tts = Core.XperiosLanguage.GetLanguageString("TeacherID_ToolTip", "Enter Teacher ID")
+        tts = XperiosLanguage.GetLanguageString("TeacherID_ToolTip", "Enter Teacher ID")
       End If
       Return tts
     End Get
@@ -481,7 +481,7 @@ Partial Public Class TuitionApplicantViewModel
     Get
       Dim tts = UserDefinedToolTip("Term1InvoiceLineID")
       If tts = "" Then
-        tts = Core.XperiosLanguage.GetLanguageString("Term1InvoiceLineID_ToolTip", "Enter Term 1 Invoice Line ID")
+        tts = XperiosLanguage.GetLanguageString("Term1InvoiceLineID_ToolTip", "Enter Term 1 Invoice Line ID")
       End If
       Return tts
     End Get
@@ -547,7 +547,7 @@ Partial Public Class TuitionApplicantViewModel
     Get
       Dim tts = UserDefinedToolTip("Term2InvoiceLineID")
       If tts = "" Then
-        tts = Core.XperiosLanguage.GetLanguageString("Term2InvoiceLineID_ToolTip", "Enter Term 2 Invoice Line ID")
+        tts = XperiosLanguage.GetLanguageString("Term2InvoiceLineID_ToolTip", "Enter Term 2 Invoice Line ID")
       End If
       Return tts
     End Get
@@ -611,7 +611,7 @@ Partial Public Class TuitionApplicantViewModel
     Get
       Dim tts = UserDefinedToolTip("Term3InvoiceLineID")
       If tts = "" Then
-        tts = Core.XperiosLanguage.GetLanguageString("Term3InvoiceLineID_ToolTip", "Enter Term 3 Invoice Line ID")
+        tts = XperiosLanguage.GetLanguageString("Term3InvoiceLineID_ToolTip", "Enter Term 3 Invoice Line ID")
       End If
       Return tts
     End Get
@@ -675,7 +675,7 @@ Partial Public Class TuitionApplicantViewModel
     Get
       Dim tts = UserDefinedToolTip("Term4InvoiceLineID")
       If tts = "" Then
-        tts = Core.XperiosLanguage.GetLanguageString("Term4InvoiceLineID_ToolTip", "Enter Term 4 Invoice Line ID")
+        tts = XperiosLanguage.GetLanguageString("Term4InvoiceLineID_ToolTip", "Enter Term 4 Invoice Line ID")
       End If
       Return tts
     End Get
@@ -739,7 +739,7 @@ Partial Public Class TuitionApplicantViewModel
     Get
       Dim tts = UserDefinedToolTip("Term5InvoiceLineID")
       If tts = "" Then
-        tts = Core.XperiosLanguage.GetLanguageString("Term5InvoiceLineID_ToolTip", "Enter Term 5 Invoice Line ID")
+        tts = XperiosLanguage.GetLanguageString("Term5InvoiceLineID_ToolTip", "Enter Term 5 Invoice Line ID")
       End If
       Return tts
     End Get

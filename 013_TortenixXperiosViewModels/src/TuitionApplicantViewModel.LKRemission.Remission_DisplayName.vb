@@ -6,7 +6,7 @@ Partial Public Class TuitionApplicantViewModel
         Get
             ' Designers get a placeholder caption. At run time this is Nothing when no lookup
             ' record is found.
-            If Core.ViewModels.Bootstrapper.IsDesignMode = True Then
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode = True Then
                 Return "(DisplayName)"
             End If
 

@@ -103,17 +103,17 @@ Public Class TuitionApplicant_DiarisePupilViewModel
         Get
 
             Select Case UserCodeCheckVisibility("NoOfDiaryRecordsAdded")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NeverShow
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NeverShow
                     Return False
 
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysShow
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AlwaysShow
                     Return True
 
                 ' In View mode a count of 0 hides the field, and a row without a model also
                 ' counts as 0.
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.HideIfViewModeIsViewButZeroOrBlank
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.HideIfViewModeIsViewButZeroOrBlank
 
-                    If Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+                    If Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
                         If NoOfDiaryRecordsAdded = 0 Then
                             Return False
                         Else

@@ -144,12 +144,12 @@ Public Class TuitionApplicant_SelectAssociatedHiresViewModel
             ' empty date only in Display mode, so the other modes keep the field open for
             ' entry. Any other result falls through to hidden.
             Select Case UserCodeCheckVisibility("DateProvided")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Dynamic
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Dynamic
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display Then
                         If Me.DateProvided Is Nothing Then
                             Return False
                         Else
@@ -254,12 +254,12 @@ Public Class TuitionApplicant_SelectAssociatedHiresViewModel
     Public ReadOnly Property DateReturnDue_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("DateReturnDue")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Dynamic
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Dynamic
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display Then
                         ' A missing due date hides the field only in Display mode under
                         ' Dynamic visibility.
                         If Me.DateReturnDue Is Nothing Then
@@ -365,12 +365,12 @@ Public Class TuitionApplicant_SelectAssociatedHiresViewModel
     Public ReadOnly Property DateReturned_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("DateReturned")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Dynamic
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Dynamic
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display Then
                         If Me.DateReturned Is Nothing Then
                             Return False
                         Else
@@ -434,12 +434,12 @@ Public Class TuitionApplicant_SelectAssociatedHiresViewModel
     Public ReadOnly Property Make_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("Make")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Dynamic
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Dynamic
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display Then
                         ' VB string equality treats Nothing as "", so both a missing make and
                         ' an empty make hide the field in Display mode.
                         If Me.Make = "" Then
@@ -503,12 +503,12 @@ Public Class TuitionApplicant_SelectAssociatedHiresViewModel
     Public ReadOnly Property Model_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("Model")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Dynamic
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Dynamic
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display Then
                         ' Nothing and "" both count as empty here.
                         If Me.Model = "" Then
                             Return False
@@ -571,12 +571,12 @@ Public Class TuitionApplicant_SelectAssociatedHiresViewModel
     Public ReadOnly Property RefID_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("RefID")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Dynamic
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Dynamic
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display Then
                         ' Nothing and "" both count as empty here.
                         If Me.RefID = "" Then
                             Return False
@@ -639,12 +639,12 @@ Public Class TuitionApplicant_SelectAssociatedHiresViewModel
     Public ReadOnly Property ResourceDsc_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("ResourceDsc")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Dynamic
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Dynamic
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display Then
                         ' Nothing and "" both count as empty here.
                         If Me.ResourceDsc = "" Then
                             Return False
@@ -710,12 +710,12 @@ Public Class TuitionApplicant_SelectAssociatedHiresViewModel
     Public ReadOnly Property ResourceGroupDsc_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("ResourceGroupDsc")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Dynamic
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Dynamic
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display Then
                         ' Nothing and "" both count as empty here.
                         If Me.ResourceGroupDsc = "" Then
                             Return False
@@ -782,12 +782,12 @@ Public Class TuitionApplicant_SelectAssociatedHiresViewModel
     Public ReadOnly Property ResourceStatus_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("ResourceStatus")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Dynamic
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Dynamic
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display Then
                         ' Status 0 counts as empty and hides the field in Display mode.
                         If Me.ResourceStatus = 0 Then
                             Return False
@@ -853,12 +853,12 @@ Public Class TuitionApplicant_SelectAssociatedHiresViewModel
     Public ReadOnly Property ResourceTypeDsc_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("ResourceTypeDsc")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.False
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.True
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Dynamic
-                    If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display Then
+                Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Dynamic
+                    If ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Display Then
                         ' Nothing and "" both count as empty here.
                         If Me.ResourceTypeDsc = "" Then
                             Return False

@@ -59,7 +59,7 @@ Partial Public Class TuitionInviteViewModel
                     Return True
 
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Models.ViewModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' In Visual Basic, a String that is Nothing compares equal to "". So a
                         ' null column, or no applicant record at all, hides the field in View mode
                         ' just as an empty value does.
@@ -116,7 +116,7 @@ Partial Public Class TuitionInviteViewModel
                     Return True
 
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Models.ViewModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         If Me.TuitionApplicant_LeaveReasonInfo = "" Then
                             Return False
                         Else
@@ -168,7 +168,7 @@ Partial Public Class TuitionInviteViewModel
                     Return True
 
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Models.ViewModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' For Guid and Date fields, empty means HasValue is False; there is no
                         ' empty-string test.
                         If Me.TuitionApplicant_LeaveReason.HasValue = False Then
@@ -220,7 +220,7 @@ Partial Public Class TuitionInviteViewModel
                     Return True
 
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Models.ViewModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         If Me.TuitionApplicant_Tags = "" Then
                             Return False
                         Else
@@ -294,7 +294,7 @@ Partial Public Class TuitionInviteViewModel
                     Return True
 
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Models.ViewModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         If Me.TuitionApplicant_OfferDate.HasValue = False Then
                             Return False
                         Else
@@ -381,7 +381,7 @@ Partial Public Class TuitionInviteViewModel
                     Return True
 
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Models.ViewModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' This tests the raw one-letter code, not the formatted text. So an
                         ' unmapped code keeps the field visible with a blank value.
                         If Me.TuitionApplicant_ActivityPlanType = "" Then
@@ -549,7 +549,7 @@ Partial Public Class TuitionInviteViewModel
                     Return True
 
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Models.ViewModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         If Me.TuitionApplicant_ChangeRequestDate.HasValue = False Then
                             Return False
                         Else
@@ -599,7 +599,7 @@ Partial Public Class TuitionInviteViewModel
                     Return True
 
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Models.ViewModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         If Me.TuitionApplicant_ChangeRequestInfo = "" Then
                             Return False
                         Else
@@ -649,7 +649,7 @@ Partial Public Class TuitionInviteViewModel
                     Return True
 
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Models.ViewModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         If Me.TuitionApplicant_TransferedTo.HasValue = False Then
                             Return False
                         Else
@@ -699,7 +699,7 @@ Partial Public Class TuitionInviteViewModel
                     Return True
 
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Models.ViewModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         If Me.TuitionApplicant_TransferedFrom.HasValue = False Then
                             Return False
                         Else
@@ -749,7 +749,7 @@ Partial Public Class TuitionInviteViewModel
                     Return True
 
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Models.ViewModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         If Me.TuitionApplicant_AcademicYear.HasValue = False Then
                             Return False
                         Else
@@ -815,7 +815,7 @@ Partial Public Class TuitionInviteViewModel
                     Return True
 
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Models.ViewModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         If Me.TuitionApplicant_AcceptedDate.HasValue = False Then
                             Return False
                         Else
@@ -865,7 +865,7 @@ Partial Public Class TuitionInviteViewModel
                     Return True
 
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Models.ViewModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         If Me.TuitionApplicant_ProgressedTo.HasValue = False Then
                             Return False
                         Else
@@ -915,7 +915,7 @@ Partial Public Class TuitionInviteViewModel
                     Return True
 
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Models.ViewModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         If Me.TuitionApplicant_ProgressedFrom.HasValue = False Then
                             Return False
                         Else

@@ -153,7 +153,7 @@ Partial Public Class VisionAssignmentItemViewModel : Inherits ListModifyItemBase
                 Case CheckVisibilityEnum.Show
                     Return (True)
                 Case CheckVisibilityEnum.Notspecified
-                    If (ViewMode = Core.ViewModeEnum.View) Then
+                    If (ViewMode = TortenixCoreEnums.ViewModeEnum.View) Then
                         If (Not AssignmentDate.HasValue) Then
                             Return (False)
                         End If
@@ -321,7 +321,7 @@ Partial Public Class VisionAssignmentItemViewModel : Inherits ListModifyItemBase
                 Case CheckVisibilityEnum.Show
                     Return (True)
                 Case CheckVisibilityEnum.Notspecified
-                    If (ViewMode = Core.ViewModeEnum.View) Then
+                    If (ViewMode = TortenixCoreEnums.ViewModeEnum.View) Then
                         ' Nothing also compares equal to "" here, so absent form content is
                         ' hidden in View mode.
                         If (TortenixFormXML = "") Then
@@ -403,7 +403,7 @@ Partial Public Class VisionAssignmentItemViewModel : Inherits ListModifyItemBase
                 Case CheckVisibilityEnum.Show
                     Return (True)
                 Case CheckVisibilityEnum.Notspecified
-                    If (ViewMode = Core.ViewModeEnum.View) Then
+                    If (ViewMode = TortenixCoreEnums.ViewModeEnum.View) Then
                         ' VB string equality treats Nothing as equal to "", so a Venue that
                         ' was never set is hidden in View mode too.
                         If (Venue = "") Then
@@ -824,7 +824,7 @@ Partial Public Class VisionAssignmentItemViewModel : Inherits ListModifyItemBase
                 Case CheckVisibilityEnum.Show
                     Return (True)
                 Case CheckVisibilityEnum.Notspecified
-                    If (ViewMode = Core.ViewModeEnum.View) Then
+                    If (ViewMode = TortenixCoreEnums.ViewModeEnum.View) Then
                         If (VisionWorkflowItem_VisionWorkflowItemDsc = "") Then
                             Return (False)
                         End If
@@ -870,7 +870,7 @@ Partial Public Class VisionAssignmentItemViewModel : Inherits ListModifyItemBase
                 Case CheckVisibilityEnum.Show
                     Return (True)
                 Case CheckVisibilityEnum.Notspecified
-                    If (ViewMode = Core.ViewModeEnum.View) Then
+                    If (ViewMode = TortenixCoreEnums.ViewModeEnum.View) Then
                         If (VisionWorkflowItem_VisionWorkflowItemNo = 0) Then
                             Return (False)
                         End If
@@ -914,7 +914,7 @@ Partial Public Class VisionAssignmentItemViewModel : Inherits ListModifyItemBase
                 Case CheckVisibilityEnum.Show
                     Return (True)
                 Case CheckVisibilityEnum.Notspecified
-                    If (ViewMode = Core.ViewModeEnum.View) Then
+                    If (ViewMode = TortenixCoreEnums.ViewModeEnum.View) Then
                         If (VisionWorkflowItem_VisionWorkflowItemPredecessor = 0) Then
                             Return (False)
                         End If
@@ -1077,7 +1077,7 @@ Partial Public Class VisionAssignmentItemViewModel : Inherits ListModifyItemBase
                 Case CheckVisibilityEnum.Show
                     Return (True)
                 Case CheckVisibilityEnum.Notspecified
-                    If (ViewMode = Core.ViewModeEnum.View) Then
+                    If (ViewMode = TortenixCoreEnums.ViewModeEnum.View) Then
                         ' Nullable Guid: in View mode the field is hidden when the step has no
                         ' form. It is also hidden when no step is selected.
                         If (VisionWorkflowItem_TortenixForm Is Nothing) Then
@@ -1123,7 +1123,7 @@ Partial Public Class VisionAssignmentItemViewModel : Inherits ListModifyItemBase
                 Case CheckVisibilityEnum.Show
                     Return (True)
                 Case CheckVisibilityEnum.Notspecified
-                    If (ViewMode = Core.ViewModeEnum.View) Then
+                    If (ViewMode = TortenixCoreEnums.ViewModeEnum.View) Then
                         ' In View mode the field is hidden when the step has no observation,
                         ' or when no step is selected.
                         If (VisionWorkflowItem_VisionObservation Is Nothing) Then
@@ -1169,7 +1169,7 @@ Partial Public Class VisionAssignmentItemViewModel : Inherits ListModifyItemBase
                 Case CheckVisibilityEnum.Show
                     Return (True)
                 Case CheckVisibilityEnum.Notspecified
-                    If (ViewMode = Core.ViewModeEnum.View) Then
+                    If (ViewMode = TortenixCoreEnums.ViewModeEnum.View) Then
                         If (VisionWorkflowItem_TaskDescription = "") Then
                             Return (False)
                         End If
@@ -1214,7 +1214,7 @@ Partial Public Class VisionAssignmentItemViewModel : Inherits ListModifyItemBase
                 Case CheckVisibilityEnum.Show
                     Return (True)
                 Case CheckVisibilityEnum.Notspecified
-                    If (ViewMode = Core.ViewModeEnum.View) Then
+                    If (ViewMode = TortenixCoreEnums.ViewModeEnum.View) Then
                         If (VisionWorkflowItem_StartDateOffset = 0) Then
                             Return (False)
                         End If
@@ -1281,7 +1281,7 @@ Partial Public Class VisionAssignmentItemViewModel : Inherits ListModifyItemBase
                 Case CheckVisibilityEnum.Show
                     Return (True)
                 Case CheckVisibilityEnum.Notspecified
-                    If (ViewMode = Core.ViewModeEnum.View) Then
+                    If (ViewMode = TortenixCoreEnums.ViewModeEnum.View) Then
                         ' VB string equality treats Nothing as equal to "", so a missing value
                         ' is hidden in View mode as well.
                         If (VisionWorkflowItem_ResponsibilityOf = "") Then
@@ -1396,7 +1396,7 @@ Partial Public Class VisionAssignmentItemViewModel : Inherits ListModifyItemBase
                 Case CheckVisibilityEnum.Show
                     Return (True)
                 Case CheckVisibilityEnum.Notspecified
-                    If (ViewMode = Core.ViewModeEnum.View) Then
+                    If (ViewMode = TortenixCoreEnums.ViewModeEnum.View) Then
                         If (VisionWorkflowItem_Duration = 0) Then
                             Return (False)
                         End If
@@ -1454,7 +1454,7 @@ Partial Public Class VisionAssignmentItemViewModel : Inherits ListModifyItemBase
                 Case CheckVisibilityEnum.Show
                     Return (True)
                 Case CheckVisibilityEnum.Notspecified
-                    If (ViewMode = Core.ViewModeEnum.View) Then
+                    If (ViewMode = TortenixCoreEnums.ViewModeEnum.View) Then
                         ' In View mode the field is hidden when the step has no submitted
                         ' date, or when no step is selected.
                         If (VisionWorkflowItem_Submitted Is Nothing) Then
@@ -1513,7 +1513,7 @@ Partial Public Class VisionAssignmentItemViewModel : Inherits ListModifyItemBase
                 Case CheckVisibilityEnum.Show
                     Return (True)
                 Case CheckVisibilityEnum.Notspecified
-                    If (ViewMode = Core.ViewModeEnum.View) Then
+                    If (ViewMode = TortenixCoreEnums.ViewModeEnum.View) Then
                         ' With no selected step, Progress is 0, so in View mode the field is
                         ' hidden exactly as for a real zero.
                         If (VisionWorkflowItem_Progress = 0) Then

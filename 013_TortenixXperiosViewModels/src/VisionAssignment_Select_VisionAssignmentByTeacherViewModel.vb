@@ -28,7 +28,7 @@ Partial Public Class VisionAssignment_Select_VisionAssignmentByTeacherViewModel
    <Core.VSEditor("tblVisionAssignment", "Moderator")>
    Public Property Moderator As System.Nullable(Of Guid)
       Get
-         If Core.ViewModels.Bootstrapper.IsDesignMode Then
+         If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
             Return Guid.Parse("00000000-0000-0000-0000-000000000000")
          ElseIf ItemModel IsNot Nothing Then
             If ItemModel.Moderator.HasValue Then
@@ -122,7 +122,7 @@ Partial Public Class VisionAssignment_Select_VisionAssignmentByTeacherViewModel
    <Core.VSEditor("tblContact", "ModeratorFirstName", MaxLength:=30)>
    Public Property ModeratorFirstName As String
       Get
-         If Core.ViewModels.Bootstrapper.IsDesignMode Then
+         If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
             Return "(FirstName Value)"
          ElseIf ItemModel IsNot Nothing Then
             Return ItemModel.ModeratorFirstName
@@ -196,7 +196,7 @@ Partial Public Class VisionAssignment_Select_VisionAssignmentByTeacherViewModel
    <Core.VSEditor("tblContact", "ModeratorLastName", MaxLength:=30)>
    Public Property ModeratorLastName As String
       Get
-         If Core.ViewModels.Bootstrapper.IsDesignMode Then
+         If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
             Return "(LastName Value)"
          ElseIf ItemModel IsNot Nothing Then
             Return ItemModel.ModeratorLastName
@@ -280,7 +280,7 @@ Partial Public Class VisionAssignment_Select_VisionAssignmentByTeacherViewModel
    <Core.VSEditor("tblVisionAssignment", "ModeratorRequested")>
    Public Property ModeratorRequested As System.Nullable(Of Date)
       Get
-         If Core.ViewModels.Bootstrapper.IsDesignMode Then
+         If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
             Return CDate("01-Jan-2000")
          ElseIf ItemModel IsNot Nothing Then
             If ItemModel.ModeratorRequested.HasValue Then
@@ -375,7 +375,7 @@ Partial Public Class VisionAssignment_Select_VisionAssignmentByTeacherViewModel
    <Core.VSEditor("tblVisionAssignment", "ModeratorResponse")>
    Public Property ModeratorResponse As Byte
       Get
-         If Core.ViewModels.Bootstrapper.IsDesignMode Then
+         If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
             Return CByte(1)
          ElseIf ItemModel IsNot Nothing Then
             Return ItemModel.ModeratorResponse
@@ -456,7 +456,7 @@ Partial Public Class VisionAssignment_Select_VisionAssignmentByTeacherViewModel
    <Core.VSEditor("tblVisionAssignment", "ModeratorResponseDate")>
    Public Property ModeratorResponseDate As System.Nullable(Of Date)
       Get
-         If Core.ViewModels.Bootstrapper.IsDesignMode Then
+         If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
             Return CDate("01-Jan-2000")
          ElseIf ItemModel IsNot Nothing Then
             If ItemModel.ModeratorResponseDate.HasValue Then
@@ -551,7 +551,7 @@ Partial Public Class VisionAssignment_Select_VisionAssignmentByTeacherViewModel
    <Core.VSEditor("tblVisionAssignment", "ModeratorResponseNote", MaxLength:=255)>
    Public Property ModeratorResponseNote As String
       Get
-         If Core.ViewModels.Bootstrapper.IsDesignMode Then
+         If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
             Return "(ModeratorResponseNote Value)"
          ElseIf ItemModel IsNot Nothing Then
             Return ItemModel.ModeratorResponseNote
@@ -623,7 +623,7 @@ Partial Public Class VisionAssignment_Select_VisionAssignmentByTeacherViewModel
    <Core.VSEditor("tblVisionAssignment", "Partner")>
    Public Property Partner As System.Nullable(Of Guid)
       Get
-         If Core.ViewModels.Bootstrapper.IsDesignMode Then
+         If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
             Return Guid.Parse("00000000-0000-0000-0000-000000000000")
          ElseIf ItemModel IsNot Nothing Then
             If ItemModel.Partner.HasValue Then
@@ -717,7 +717,7 @@ Partial Public Class VisionAssignment_Select_VisionAssignmentByTeacherViewModel
    <Core.VSEditor("tblContact", "PartnerFirstName", MaxLength:=30)>
    Public Property PartnerFirstName As String
       Get
-         If Core.ViewModels.Bootstrapper.IsDesignMode Then
+         If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
             Return "(FirstName Value)"
          ElseIf ItemModel IsNot Nothing Then
             Return ItemModel.PartnerFirstName
@@ -790,7 +790,7 @@ Partial Public Class VisionAssignment_Select_VisionAssignmentByTeacherViewModel
    <Core.VSEditor("tblContact", "PartnerLastname", MaxLength:=30)>
    Public Property PartnerLastname As String
       Get
-         If Core.ViewModels.Bootstrapper.IsDesignMode Then
+         If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
             Return "(LastName Value)"
          ElseIf ItemModel IsNot Nothing Then
             Return ItemModel.PartnerLastname
@@ -874,7 +874,7 @@ Partial Public Class VisionAssignment_Select_VisionAssignmentByTeacherViewModel
    <Core.VSEditor("tblVisionAssignment", "PartnerRequested")>
    Public Property PartnerRequested As System.Nullable(Of Date)
       Get
-         If Core.ViewModels.Bootstrapper.IsDesignMode Then
+         If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
             Return CDate("01-Jan-2000")
          ElseIf ItemModel IsNot Nothing Then
             If ItemModel.PartnerRequested.HasValue Then
@@ -969,7 +969,7 @@ Partial Public Class VisionAssignment_Select_VisionAssignmentByTeacherViewModel
    <Core.VSEditor("tblVisionAssignment", "PartnerResponse")>
    Public Property PartnerResponse As System.Nullable(Of Byte)
       Get
-         If Core.ViewModels.Bootstrapper.IsDesignMode Then
+         If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
             Return CByte(1)
          ElseIf ItemModel IsNot Nothing Then
             If ItemModel.PartnerResponse.HasValue Then
@@ -1069,7 +1069,7 @@ Partial Public Class VisionAssignment_Select_VisionAssignmentByTeacherViewModel
    <Core.VSEditor("tblVisionAssignment", "PartnerResponseDate")>
    Public Property PartnerResponseDate As System.Nullable(Of Date)
       Get
-         If Core.ViewModels.Bootstrapper.IsDesignMode Then
+         If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
             Return CDate("01-Jan-2000")
          ElseIf ItemModel IsNot Nothing Then
             If ItemModel.PartnerResponseDate.HasValue Then
@@ -1164,7 +1164,7 @@ Partial Public Class VisionAssignment_Select_VisionAssignmentByTeacherViewModel
    <Core.VSEditor("tblVisionAssignment", "PartnerResponseNote", MaxLength:=255)>
    Public Property PartnerResponseNote As String
       Get
-         If Core.ViewModels.Bootstrapper.IsDesignMode Then
+         If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
             Return "(PartnerResponseNote Value)"
          ElseIf ItemModel IsNot Nothing Then
             Return ItemModel.PartnerResponseNote
@@ -1236,7 +1236,7 @@ Partial Public Class VisionAssignment_Select_VisionAssignmentByTeacherViewModel
    <Core.VSEditor("tblContact", "TeacherFirstName", MaxLength:=30)>
    Public Property TeacherFirstName As String
       Get
-         If Core.ViewModels.Bootstrapper.IsDesignMode Then
+         If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
             Return "(FirstName Value)"
          ElseIf ItemModel IsNot Nothing Then
             Return ItemModel.TeacherFirstName
@@ -1308,7 +1308,7 @@ Partial Public Class VisionAssignment_Select_VisionAssignmentByTeacherViewModel
    <Core.VSEditor("tblVisionAssignment", "TeacherID")>
    Public Property TeacherID As Guid
       Get
-         If Core.ViewModels.Bootstrapper.IsDesignMode Then
+         If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
             Return Guid.Parse("00000000-0000-0000-0000-000000000000")
          ElseIf ItemModel IsNot Nothing Then
             Return ItemModel.TeacherID
@@ -1377,7 +1377,7 @@ Partial Public Class VisionAssignment_Select_VisionAssignmentByTeacherViewModel
    <Core.VSEditor("tblContact", "TeacherLastName", MaxLength:=30)>
    Public Property TeacherLastName As String
       Get
-         If Core.ViewModels.Bootstrapper.IsDesignMode Then
+         If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
             Return "(LastName Value)"
          ElseIf ItemModel IsNot Nothing Then
             Return ItemModel.TeacherLastName
@@ -1449,7 +1449,7 @@ Partial Public Class VisionAssignment_Select_VisionAssignmentByTeacherViewModel
    <Core.VSEditor("tblVisionAssignment", "VisionAssignment")>
    Public Property VisionAssignment As Guid
       Get
-         If Core.ViewModels.Bootstrapper.IsDesignMode Then
+         If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
             Return Guid.Parse("00000000-0000-0000-0000-000000000000")
          ElseIf ItemModel IsNot Nothing Then
             Return ItemModel.VisionAssignment
@@ -1518,7 +1518,7 @@ Partial Public Class VisionAssignment_Select_VisionAssignmentByTeacherViewModel
    <Core.VSEditor("tblVisionAssignment", "VisionPeriod")>
    Public Property VisionPeriod As Guid
       Get
-         If Core.ViewModels.Bootstrapper.IsDesignMode Then
+         If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
             Return Guid.Parse("00000000-0000-0000-0000-000000000000")
          ElseIf ItemModel IsNot Nothing Then
             Return ItemModel.VisionPeriod
@@ -1587,7 +1587,7 @@ Partial Public Class VisionAssignment_Select_VisionAssignmentByTeacherViewModel
    <Core.VSEditor("", "VisionPeriodDsc", MaxLength:=358)>
    Public Property VisionPeriodDsc As String
       Get
-         If Core.ViewModels.Bootstrapper.IsDesignMode Then
+         If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
             Return "(VisionPeriodDsc Value)"
          ElseIf ItemModel IsNot Nothing Then
             Return ItemModel.VisionPeriodDsc
@@ -1659,7 +1659,7 @@ Partial Public Class VisionAssignment_Select_VisionAssignmentByTeacherViewModel
    <Core.VSEditor("tblVisionAssignment", "VisionWorkflow")>
    Public Property VisionWorkflow As Guid
       Get
-         If Core.ViewModels.Bootstrapper.IsDesignMode Then
+         If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
             Return Guid.Parse("00000000-0000-0000-0000-000000000000")
          ElseIf ItemModel IsNot Nothing Then
             Return ItemModel.VisionWorkflow
@@ -1728,7 +1728,7 @@ Partial Public Class VisionAssignment_Select_VisionAssignmentByTeacherViewModel
    <Core.VSEditor("tblVisionWorkflow", "VisionWorkflowDsc", MaxLength:=100)>
    Public Property VisionWorkflowDsc As String
       Get
-         If Core.ViewModels.Bootstrapper.IsDesignMode Then
+         If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
             Return "(VisionWorkflowDsc Value)"
          ElseIf ItemModel IsNot Nothing Then
             Return ItemModel.VisionWorkflowDsc
@@ -1813,7 +1813,7 @@ Partial Public Class VisionAssignment_Select_VisionAssignmentByTeacherViewModel
       ' Attachd to Parents' listBaseView
       ' and is to be added to the ListView
 
-      If Not Core.ViewModels.Bootstrapper.IsDesignMode Then
+      If Not Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then
          Me.ParentListCollection = ParentCollection
          Me.Attached = Attach
          If Attach Then

@@ -78,7 +78,7 @@ Partial Public Class VisionObservationQuestionResponseViewModel
       Dim label As String = ""
       ' A label supplied by user code wins. Otherwise the language string for the key is used,
       ' with the given English text as the fallback.
-      If Not UserGetLabelDsc("Notes", label) Then label = Xperios.XperiosLanguage.GetLanguageString("Notes", "Notes")
+      If Not UserGetLabelDsc("Notes", label) Then label = XperiosLanguage.GetLanguageString("Notes", "Notes")
       Return label
     End Get
   End Property
@@ -107,7 +107,7 @@ Partial Public Class VisionObservationQuestionResponseViewModel
       Dim ToolTip As String = UserDefinedToolTip("Notes")
       ' An empty user tooltip falls back to the language string, which in turn falls back to the
       ' given English text.
-      If ToolTip = "" Then ToolTip = Xperios.XperiosLanguage.GetLanguageString("Notes_ToolTip", "Enter Notes")
+      If ToolTip = "" Then ToolTip = XperiosLanguage.GetLanguageString("Notes_ToolTip", "Enter Notes")
       Return ToolTip
     End Get
   End Property
@@ -141,7 +141,7 @@ Partial Public Class VisionObservationQuestionResponseViewModel
   Public ReadOnly Property SelectedAnswer_Label As String
     Get
       Dim label As String = ""
-      If Not UserGetLabelDsc("SelectedAnswer", label) Then label = Xperios.XperiosLanguage.GetLanguageString("SelectedAnswer", "Selected Answer")
+      If Not UserGetLabelDsc("SelectedAnswer", label) Then label = XperiosLanguage.GetLanguageString("SelectedAnswer", "Selected Answer")
       Return label
     End Get
   End Property
@@ -166,7 +166,7 @@ Partial Public Class VisionObservationQuestionResponseViewModel
   Public ReadOnly Property SelectedAnswer_ToolTip As String
     Get
       Dim ToolTip As String = UserDefinedToolTip("SelectedAnswer")
-      If ToolTip = "" Then ToolTip = Xperios.XperiosLanguage.GetLanguageString("SelectedAnswer_ToolTip", "Enter Selected Answer")
+      If ToolTip = "" Then ToolTip = XperiosLanguage.GetLanguageString("SelectedAnswer_ToolTip", "Enter Selected Answer")
       Return ToolTip
     End Get
   End Property
@@ -202,7 +202,7 @@ Partial Public Class VisionObservationQuestionResponseViewModel
   Public ReadOnly Property VisionObservationCategoryResponse_Label As String
     Get
       Dim label As String = ""
-      If Not UserGetLabelDsc("VisionObservationCategoryResponse", label) Then label = Xperios.XperiosLanguage.GetLanguageString("VisionObservationCategoryResponse", "Vision Observation Category Response")
+      If Not UserGetLabelDsc("VisionObservationCategoryResponse", label) Then label = XperiosLanguage.GetLanguageString("VisionObservationCategoryResponse", "Vision Observation Category Response")
       Return label
     End Get
   End Property
@@ -225,7 +225,7 @@ Partial Public Class VisionObservationQuestionResponseViewModel
   Public ReadOnly Property VisionObservationCategoryResponse_ToolTip As String
     Get
       Dim ToolTip As String = UserDefinedToolTip("VisionObservationCategoryResponse")
-      If ToolTip = "" Then ToolTip = Xperios.XperiosLanguage.GetLanguageString("VisionObservationCategoryResponse_ToolTip", "Enter Vision Observation Category Response")
+      If ToolTip = "" Then ToolTip = XperiosLanguage.GetLanguageString("VisionObservationCategoryResponse_ToolTip", "Enter Vision Observation Category Response")
       Return ToolTip
     End Get
   End Property
@@ -259,7 +259,7 @@ Partial Public Class VisionObservationQuestionResponseViewModel
   Public ReadOnly Property VisionObservationQuestion_Label As String
     Get
       Dim label As String = ""
-      If Not UserGetLabelDsc("VisionObservationQuestion", label) Then label = Xperios.XperiosLanguage.GetLanguageString("VisionObservationQuestion", "Vision Observation Question")
+      If Not UserGetLabelDsc("VisionObservationQuestion", label) Then label = XperiosLanguage.GetLanguageString("VisionObservationQuestion", "Vision Observation Question")
       Return label
     End Get
   End Property
@@ -282,7 +282,7 @@ Partial Public Class VisionObservationQuestionResponseViewModel
   Public ReadOnly Property VisionObservationQuestion_ToolTip As String
     Get
       Dim ToolTip As String = UserDefinedToolTip("VisionObservationQuestion")
-      If ToolTip = "" Then ToolTip = Xperios.XperiosLanguage.GetLanguageString("VisionObservationQuestion_ToolTip", "Enter Vision Observation Question")
+      If ToolTip = "" Then ToolTip = XperiosLanguage.GetLanguageString("VisionObservationQuestion_ToolTip", "Enter Vision Observation Question")
       Return ToolTip
     End Get
   End Property
@@ -313,7 +313,7 @@ Partial Public Class VisionObservationQuestionResponseViewModel
   Public ReadOnly Property VisionObservationQuestionResponse_Label As String
     Get
       Dim label As String = ""
-      If Not UserGetLabelDsc("VisionObservationQuestionResponse", label) Then label = Xperios.XperiosLanguage.GetLanguageString("VisionObservationQuestionResponse", "Vision Observation Question Response")
+      If Not UserGetLabelDsc("VisionObservationQuestionResponse", label) Then label = XperiosLanguage.GetLanguageString("VisionObservationQuestionResponse", "Vision Observation Question Response")
       Return label
     End Get
   End Property
@@ -336,7 +336,7 @@ Partial Public Class VisionObservationQuestionResponseViewModel
   Public ReadOnly Property VisionObservationQuestionResponse_ToolTip As String
     Get
       Dim ToolTip As String = UserDefinedToolTip("VisionObservationQuestionResponse")
-      If ToolTip = "" Then ToolTip = Xperios.XperiosLanguage.GetLanguageString("VisionObservationQuestionResponse_ToolTip", "Enter Vision Observation Question Response")
+      If ToolTip = "" Then ToolTip = XperiosLanguage.GetLanguageString("VisionObservationQuestionResponse_ToolTip", "Enter Vision Observation Question Response")
       Return ToolTip
     End Get
   End Property
@@ -475,7 +475,7 @@ Partial Public Class VisionObservationQuestionResponseViewModel
       ' VisionObservationQuestion_VisionObservationCategory also uses. One translation serves
       ' both labels, while user-code overrides stay separate because they use the prefixed
       ' names.
-      If Not UserGetLabelDsc("VisionObservationCategoryResponse_VisionObservationCategory", label) Then label = Xperios.XperiosLanguage.GetLanguageString("VisionObservationCategory", "Vision Observation Category")
+      If Not UserGetLabelDsc("VisionObservationCategoryResponse_VisionObservationCategory", label) Then label = XperiosLanguage.GetLanguageString("VisionObservationCategory", "Vision Observation Category")
       Return label
     End Get
   End Property
@@ -510,7 +510,7 @@ Partial Public Class VisionObservationQuestionResponseViewModel
   Public ReadOnly Property VisionObservationCategoryResponse_VisionObservationSectionResponse_Label As String
     Get
       Dim label As String = ""
-      If Not UserGetLabelDsc("VisionObservationCategoryResponse_VisionObservationSectionResponse", label) Then label = Xperios.XperiosLanguage.GetLanguageString("VisionObservationSectionResponse", "Vision Observation Section Response")
+      If Not UserGetLabelDsc("VisionObservationCategoryResponse_VisionObservationSectionResponse", label) Then label = XperiosLanguage.GetLanguageString("VisionObservationSectionResponse", "Vision Observation Section Response")
       Return label
     End Get
   End Property
@@ -547,7 +547,7 @@ Partial Public Class VisionObservationQuestionResponseViewModel
   Public ReadOnly Property VisionObservationCategoryResponse_NoOfQuestionsAnswered_Label As String
     Get
       Dim label As String = ""
-      If Not UserGetLabelDsc("VisionObservationCategoryResponse_NoOfQuestionsAnswered", label) Then label = Xperios.XperiosLanguage.GetLanguageString("NoOfQuestionsAnswered", "No Of Questions Answered")
+      If Not UserGetLabelDsc("VisionObservationCategoryResponse_NoOfQuestionsAnswered", label) Then label = XperiosLanguage.GetLanguageString("NoOfQuestionsAnswered", "No Of Questions Answered")
       Return label
     End Get
   End Property
@@ -584,7 +584,7 @@ Partial Public Class VisionObservationQuestionResponseViewModel
       Dim label As String = ""
       ' The fallback text omits "Dsc", so by default this label reads the same as the
       ' VisionObservationQuestion label.
-      If Not UserGetLabelDsc("VisionObservationQuestion_VisionObservationQuestionDsc", label) Then label = Xperios.XperiosLanguage.GetLanguageString("VisionObservationQuestionDsc", "Vision Observation Question")
+      If Not UserGetLabelDsc("VisionObservationQuestion_VisionObservationQuestionDsc", label) Then label = XperiosLanguage.GetLanguageString("VisionObservationQuestionDsc", "Vision Observation Question")
       Return label
     End Get
   End Property
@@ -619,7 +619,7 @@ Partial Public Class VisionObservationQuestionResponseViewModel
   Public ReadOnly Property VisionObservationQuestion_VisionObservationQuestionNo_Label As String
     Get
       Dim label As String = ""
-      If Not UserGetLabelDsc("VisionObservationQuestion_VisionObservationQuestionNo", label) Then label = Xperios.XperiosLanguage.GetLanguageString("VisionObservationQuestionNo", "Vision Observation Question No")
+      If Not UserGetLabelDsc("VisionObservationQuestion_VisionObservationQuestionNo", label) Then label = XperiosLanguage.GetLanguageString("VisionObservationQuestionNo", "Vision Observation Question No")
       Return label
     End Get
   End Property
@@ -652,7 +652,7 @@ Partial Public Class VisionObservationQuestionResponseViewModel
   Public ReadOnly Property VisionObservationQuestion_VisionObservationCategory_Label As String
     Get
       Dim label As String = ""
-      If Not UserGetLabelDsc("VisionObservationQuestion_VisionObservationCategory", label) Then label = Xperios.XperiosLanguage.GetLanguageString("VisionObservationCategory", "Vision Observation Category")
+      If Not UserGetLabelDsc("VisionObservationQuestion_VisionObservationCategory", label) Then label = XperiosLanguage.GetLanguageString("VisionObservationCategory", "Vision Observation Category")
       Return label
     End Get
   End Property
@@ -685,7 +685,7 @@ Partial Public Class VisionObservationQuestionResponseViewModel
   Public ReadOnly Property VisionObservationQuestion_QuestionExplanation_Label As String
     Get
       Dim label As String = ""
-      If Not UserGetLabelDsc("VisionObservationQuestion_QuestionExplanation", label) Then label = Xperios.XperiosLanguage.GetLanguageString("QuestionExplanation", "Question Explanation")
+      If Not UserGetLabelDsc("VisionObservationQuestion_QuestionExplanation", label) Then label = XperiosLanguage.GetLanguageString("QuestionExplanation", "Question Explanation")
       Return label
     End Get
   End Property
@@ -718,7 +718,7 @@ Partial Public Class VisionObservationQuestionResponseViewModel
   Public ReadOnly Property VisionObservationQuestion_Answer1_Label As String
     Get
       Dim label As String = ""
-      If Not UserGetLabelDsc("VisionObservationQuestion_Answer1", label) Then label = Xperios.XperiosLanguage.GetLanguageString("Answer1", "Answer 1")
+      If Not UserGetLabelDsc("VisionObservationQuestion_Answer1", label) Then label = XperiosLanguage.GetLanguageString("Answer1", "Answer 1")
       Return label
     End Get
   End Property
@@ -753,7 +753,7 @@ Partial Public Class VisionObservationQuestionResponseViewModel
   Public ReadOnly Property VisionObservationQuestion_Answer2_Label As String
     Get
       Dim label As String = ""
-      If Not UserGetLabelDsc("VisionObservationQuestion_Answer2", label) Then label = Xperios.XperiosLanguage.GetLanguageString("Answer2", "Answer 2")
+      If Not UserGetLabelDsc("VisionObservationQuestion_Answer2", label) Then label = XperiosLanguage.GetLanguageString("Answer2", "Answer 2")
       Return label
     End Get
   End Property
@@ -786,7 +786,7 @@ Partial Public Class VisionObservationQuestionResponseViewModel
   Public ReadOnly Property VisionObservationQuestion_Answer3_Label As String
     Get
       Dim label As String = ""
-      If Not UserGetLabelDsc("VisionObservationQuestion_Answer3", label) Then label = Xperios.XperiosLanguage.GetLanguageString("Answer3", "Answer 3")
+      If Not UserGetLabelDsc("VisionObservationQuestion_Answer3", label) Then label = XperiosLanguage.GetLanguageString("Answer3", "Answer 3")
       Return label
     End Get
   End Property
@@ -819,7 +819,7 @@ Partial Public Class VisionObservationQuestionResponseViewModel
   Public ReadOnly Property VisionObservationQuestion_Answer4_Label As String
     Get
       Dim label As String = ""
-      If Not UserGetLabelDsc("VisionObservationQuestion_Answer4", label) Then label = Xperios.XperiosLanguage.GetLanguageString("Answer4", "Answer 4")
+      If Not UserGetLabelDsc("VisionObservationQuestion_Answer4", label) Then label = XperiosLanguage.GetLanguageString("Answer4", "Answer 4")
       Return label
     End Get
   End Property
@@ -852,7 +852,7 @@ Partial Public Class VisionObservationQuestionResponseViewModel
   Public ReadOnly Property VisionObservationQuestion_Answer5_Label As String
     Get
       Dim label As String = ""
-      If Not UserGetLabelDsc("VisionObservationQuestion_Answer5", label) Then label = Xperios.XperiosLanguage.GetLanguageString("Answer5", "Answer 5")
+      If Not UserGetLabelDsc("VisionObservationQuestion_Answer5", label) Then label = XperiosLanguage.GetLanguageString("Answer5", "Answer 5")
       Return label
     End Get
   End Property
@@ -885,7 +885,7 @@ Partial Public Class VisionObservationQuestionResponseViewModel
   Public ReadOnly Property VisionObservationQuestion_Answer6_Label As String
     Get
       Dim label As String = ""
-      If Not UserGetLabelDsc("VisionObservationQuestion_Answer6", label) Then label = Xperios.XperiosLanguage.GetLanguageString("Answer6", "Answer 6")
+      If Not UserGetLabelDsc("VisionObservationQuestion_Answer6", label) Then label = XperiosLanguage.GetLanguageString("Answer6", "Answer 6")
       Return label
     End Get
   End Property
@@ -918,7 +918,7 @@ Partial Public Class VisionObservationQuestionResponseViewModel
   Public ReadOnly Property VisionObservationQuestion_Answer7_Label As String
     Get
       Dim label As String = ""
-      If Not UserGetLabelDsc("VisionObservationQuestion_Answer7", label) Then label = Xperios.XperiosLanguage.GetLanguageString("Answer7", "Answer 7")
+      If Not UserGetLabelDsc("VisionObservationQuestion_Answer7", label) Then label = XperiosLanguage.GetLanguageString("Answer7", "Answer 7")
       Return label
     End Get
   End Property
@@ -951,7 +951,7 @@ Partial Public Class VisionObservationQuestionResponseViewModel
   Public ReadOnly Property VisionObservationQuestion_Answer8_Label As String
     Get
       Dim label As String = ""
-      If Not UserGetLabelDsc("VisionObservationQuestion_Answer8", label) Then label = Xperios.XperiosLanguage.GetLanguageString("Answer8", "Answer 8")
+      If Not UserGetLabelDsc("VisionObservationQuestion_Answer8", label) Then label = XperiosLanguage.GetLanguageString("Answer8", "Answer 8")
       Return label
     End Get
   End Property
@@ -986,7 +986,7 @@ Partial Public Class VisionObservationQuestionResponseViewModel
   Public ReadOnly Property VisionObservationQuestion_Answer1Points_Label As String
     Get
       Dim label As String = ""
-      If Not UserGetLabelDsc("VisionObservationQuestion_Answer1Points", label) Then label = Xperios.XperiosLanguage.GetLanguageString("Answer1Points", "Answer 1 Points")
+      If Not UserGetLabelDsc("VisionObservationQuestion_Answer1Points", label) Then label = XperiosLanguage.GetLanguageString("Answer1Points", "Answer 1 Points")
       Return label
     End Get
   End Property
@@ -1019,7 +1019,7 @@ Partial Public Class VisionObservationQuestionResponseViewModel
   Public ReadOnly Property VisionObservationQuestion_Answer2Points_Label As String
     Get
       Dim label As String = ""
-      If Not UserGetLabelDsc("VisionObservationQuestion_Answer2Points", label) Then label = Xperios.XperiosLanguage.GetLanguageString("Answer2Points", "Answer 2 Points")
+      If Not UserGetLabelDsc("VisionObservationQuestion_Answer2Points", label) Then label = XperiosLanguage.GetLanguageString("Answer2Points", "Answer 2 Points")
       Return label
     End Get
   End Property
@@ -1052,7 +1052,7 @@ Partial Public Class VisionObservationQuestionResponseViewModel
   Public ReadOnly Property VisionObservationQuestion_Answer3Points_Label As String
     Get
       Dim label As String = ""
-      If Not UserGetLabelDsc("VisionObservationQuestion_Answer3Points", label) Then label = Xperios.XperiosLanguage.GetLanguageString("Answer3Points", "Answer 3 Points")
+      If Not UserGetLabelDsc("VisionObservationQuestion_Answer3Points", label) Then label = XperiosLanguage.GetLanguageString("Answer3Points", "Answer 3 Points")
       Return label
     End Get
   End Property
@@ -1085,7 +1085,7 @@ Partial Public Class VisionObservationQuestionResponseViewModel
   Public ReadOnly Property VisionObservationQuestion_Answer4Points_Label As String
     Get
       Dim label As String = ""
-      If Not UserGetLabelDsc("VisionObservationQuestion_Answer4Points", label) Then label = Xperios.XperiosLanguage.GetLanguageString("Answer4Points", "Answer 4 Points")
+      If Not UserGetLabelDsc("VisionObservationQuestion_Answer4Points", label) Then label = XperiosLanguage.GetLanguageString("Answer4Points", "Answer 4 Points")
       Return label
     End Get
   End Property
@@ -1118,7 +1118,7 @@ Partial Public Class VisionObservationQuestionResponseViewModel
   Public ReadOnly Property VisionObservationQuestion_Answer5Points_Label As String
     Get
       Dim label As String = ""
-      If Not UserGetLabelDsc("VisionObservationQuestion_Answer5Points", label) Then label = Xperios.XperiosLanguage.GetLanguageString("Answer5Points", "Answer 5 Points")
+      If Not UserGetLabelDsc("VisionObservationQuestion_Answer5Points", label) Then label = XperiosLanguage.GetLanguageString("Answer5Points", "Answer 5 Points")
       Return label
     End Get
   End Property
@@ -1151,7 +1151,7 @@ Partial Public Class VisionObservationQuestionResponseViewModel
   Public ReadOnly Property VisionObservationQuestion_Answer6Points_Label As String
     Get
       Dim label As String = ""
-      If Not UserGetLabelDsc("VisionObservationQuestion_Answer6Points", label) Then label = Xperios.XperiosLanguage.GetLanguageString("Answer6Points", "Answer 6 Points")
+      If Not UserGetLabelDsc("VisionObservationQuestion_Answer6Points", label) Then label = XperiosLanguage.GetLanguageString("Answer6Points", "Answer 6 Points")
       Return label
     End Get
   End Property
@@ -1184,7 +1184,7 @@ Partial Public Class VisionObservationQuestionResponseViewModel
   Public ReadOnly Property VisionObservationQuestion_Answer7Points_Label As String
     Get
       Dim label As String = ""
-      If Not UserGetLabelDsc("VisionObservationQuestion_Answer7Points", label) Then label = Xperios.XperiosLanguage.GetLanguageString("Answer7Points", "Answer 7 Points")
+      If Not UserGetLabelDsc("VisionObservationQuestion_Answer7Points", label) Then label = XperiosLanguage.GetLanguageString("Answer7Points", "Answer 7 Points")
       Return label
     End Get
   End Property
@@ -1217,7 +1217,7 @@ Partial Public Class VisionObservationQuestionResponseViewModel
   Public ReadOnly Property VisionObservationQuestion_Answer8Points_Label As String
     Get
       Dim label As String = ""
-      If Not UserGetLabelDsc("VisionObservationQuestion_Answer8Points", label) Then label = Xperios.XperiosLanguage.GetLanguageString("Answer8Points", "Answer 8 Points")
+      If Not UserGetLabelDsc("VisionObservationQuestion_Answer8Points", label) Then label = XperiosLanguage.GetLanguageString("Answer8Points", "Answer 8 Points")
       Return label
     End Get
   End Property
@@ -1240,7 +1240,7 @@ Partial Public Class VisionObservationQuestionResponseViewModel
   Public ReadOnly Property VisionObservationQuestion_Archive_Label As String
     Get
       Dim label As String = ""
-      If Not UserGetLabelDsc("VisionObservationQuestion_Archive", label) Then label = Xperios.XperiosLanguage.GetLanguageString("Archive", "Archive")
+      If Not UserGetLabelDsc("VisionObservationQuestion_Archive", label) Then label = XperiosLanguage.GetLanguageString("Archive", "Archive")
       Return label
     End Get
   End Property

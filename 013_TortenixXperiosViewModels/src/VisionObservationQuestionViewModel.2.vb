@@ -15,7 +15,7 @@ Partial Public Class VisionObservationQuestionViewModel
         '===================================================================================================
         Get
             ' In the designer a fixed placeholder is returned and neither model is read.
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return "(Answer1 Value)"
+            If Bootstrapper.IsDesignMode Then Return "(Answer1 Value)"
             ' ItemModel is read first, then the lookup row. With neither, the getter returns
             ' Nothing.
             If ItemModel IsNot Nothing Then
@@ -94,7 +94,7 @@ Partial Public Class VisionObservationQuestionViewModel
         '===================================================================================================
         Get
             ' Design mode shows 1 point without touching ItemModel or the lookup row.
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return 1
+            If Bootstrapper.IsDesignMode Then Return 1
             If ItemModel IsNot Nothing Then
                 Return ItemModel.Answer1Points
             ElseIf LKVisionObservationQuestionViewModel IsNot Nothing Then
@@ -161,7 +161,7 @@ Partial Public Class VisionObservationQuestionViewModel
         '===================================================================================================
         Get
             ' Same sources and designer placeholder as Answer1.
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return "(Answer2 Value)"
+            If Bootstrapper.IsDesignMode Then Return "(Answer2 Value)"
             If ItemModel IsNot Nothing Then
                 Return ItemModel.Answer2
             ElseIf LKVisionObservationQuestionViewModel IsNot Nothing Then
@@ -227,7 +227,7 @@ Partial Public Class VisionObservationQuestionViewModel
     Public Property Answer2Points() As Byte
         '===================================================================================================
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return 1
+            If Bootstrapper.IsDesignMode Then Return 1
             If ItemModel IsNot Nothing Then
                 Return ItemModel.Answer2Points
             ElseIf LKVisionObservationQuestionViewModel IsNot Nothing Then
@@ -288,7 +288,7 @@ Partial Public Class VisionObservationQuestionViewModel
     Public Property Answer3() As String
         '===================================================================================================
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return "(Answer3 Value)"
+            If Bootstrapper.IsDesignMode Then Return "(Answer3 Value)"
             If ItemModel IsNot Nothing Then
                 Return ItemModel.Answer3
             ElseIf LKVisionObservationQuestionViewModel IsNot Nothing Then
@@ -350,7 +350,7 @@ Partial Public Class VisionObservationQuestionViewModel
     Public Property Answer3Points() As Byte
         '===================================================================================================
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return 1
+            If Bootstrapper.IsDesignMode Then Return 1
             If ItemModel IsNot Nothing Then
                 Return ItemModel.Answer3Points
             ElseIf LKVisionObservationQuestionViewModel IsNot Nothing Then
@@ -410,7 +410,7 @@ Partial Public Class VisionObservationQuestionViewModel
     Public Property Answer4() As String
         '===================================================================================================
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return "(Answer4 Value)"
+            If Bootstrapper.IsDesignMode Then Return "(Answer4 Value)"
             If ItemModel IsNot Nothing Then
                 Return ItemModel.Answer4
             ElseIf LKVisionObservationQuestionViewModel IsNot Nothing Then
@@ -472,7 +472,7 @@ Partial Public Class VisionObservationQuestionViewModel
     Public Property Answer4Points() As Byte
         '===================================================================================================
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return 1
+            If Bootstrapper.IsDesignMode Then Return 1
             If ItemModel IsNot Nothing Then
                 Return ItemModel.Answer4Points
             ElseIf LKVisionObservationQuestionViewModel IsNot Nothing Then
@@ -532,7 +532,7 @@ Partial Public Class VisionObservationQuestionViewModel
     Public Property Answer5() As String
         '===================================================================================================
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return "(Answer5 Value)"
+            If Bootstrapper.IsDesignMode Then Return "(Answer5 Value)"
             If ItemModel IsNot Nothing Then
                 Return ItemModel.Answer5
             ElseIf LKVisionObservationQuestionViewModel IsNot Nothing Then
@@ -595,7 +595,7 @@ Partial Public Class VisionObservationQuestionViewModel
     Public Property Answer5Points() As Byte
         '===================================================================================================
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return 1
+            If Bootstrapper.IsDesignMode Then Return 1
             If ItemModel IsNot Nothing Then
                 Return ItemModel.Answer5Points
             ElseIf LKVisionObservationQuestionViewModel IsNot Nothing Then
@@ -655,7 +655,7 @@ Partial Public Class VisionObservationQuestionViewModel
     Public Property Answer6() As String
         '===================================================================================================
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return "(Answer6 Value)"
+            If Bootstrapper.IsDesignMode Then Return "(Answer6 Value)"
             If ItemModel IsNot Nothing Then
                 Return ItemModel.Answer6
             ElseIf LKVisionObservationQuestionViewModel IsNot Nothing Then
@@ -717,7 +717,7 @@ Partial Public Class VisionObservationQuestionViewModel
     Public Property Answer6Points() As Byte
         '===================================================================================================
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return 1
+            If Bootstrapper.IsDesignMode Then Return 1
             If ItemModel IsNot Nothing Then
                 Return ItemModel.Answer6Points
             ElseIf LKVisionObservationQuestionViewModel IsNot Nothing Then
@@ -776,7 +776,7 @@ Partial Public Class VisionObservationQuestionViewModel
     Public Property Answer7() As String
         '===================================================================================================
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return "(Answer7 Value)"
+            If Bootstrapper.IsDesignMode Then Return "(Answer7 Value)"
             If ItemModel IsNot Nothing Then
                 Return ItemModel.Answer7
             ElseIf LKVisionObservationQuestionViewModel IsNot Nothing Then
@@ -838,7 +838,7 @@ Partial Public Class VisionObservationQuestionViewModel
     Public Property Answer7Points() As Byte
         '===================================================================================================
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return 1
+            If Bootstrapper.IsDesignMode Then Return 1
             If ItemModel IsNot Nothing Then
                 Return ItemModel.Answer7Points
             ElseIf LKVisionObservationQuestionViewModel IsNot Nothing Then
@@ -897,7 +897,7 @@ Partial Public Class VisionObservationQuestionViewModel
     Public Property Answer8() As String
         '===================================================================================================
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return "(Answer8 Value)"
+            If Bootstrapper.IsDesignMode Then Return "(Answer8 Value)"
             If ItemModel IsNot Nothing Then
                 Return ItemModel.Answer8
             ElseIf LKVisionObservationQuestionViewModel IsNot Nothing Then
@@ -960,7 +960,7 @@ Partial Public Class VisionObservationQuestionViewModel
     Public Property Answer8Points() As Byte
         '===================================================================================================
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return 1
+            If Bootstrapper.IsDesignMode Then Return 1
             If ItemModel IsNot Nothing Then
                 Return ItemModel.Answer8Points
             ElseIf LKVisionObservationQuestionViewModel IsNot Nothing Then
@@ -1019,7 +1019,7 @@ Partial Public Class VisionObservationQuestionViewModel
     Public Property QuestionExplanation() As String
         '===================================================================================================
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return "(QuestionExplanation Value)"
+            If Bootstrapper.IsDesignMode Then Return "(QuestionExplanation Value)"
             If ItemModel IsNot Nothing Then
                 Return ItemModel.QuestionExplanation
             ElseIf LKVisionObservationQuestionViewModel IsNot Nothing Then
@@ -1083,7 +1083,7 @@ Partial Public Class VisionObservationQuestionViewModel
     Public Property VisionObservationCategory() As Guid
         '===================================================================================================
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
+            If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             If ItemModel IsNot Nothing Then
                 Return ItemModel.VisionObservationCategory
             ElseIf LKVisionObservationQuestionViewModel IsNot Nothing Then
@@ -1144,7 +1144,7 @@ Partial Public Class VisionObservationQuestionViewModel
     Public Property VisionObservationQuestion() As Guid
         '===================================================================================================
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
+            If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             If ItemModel IsNot Nothing Then
                 Return ItemModel.VisionObservationQuestion
             ElseIf LKVisionObservationQuestionViewModel IsNot Nothing Then
@@ -1205,7 +1205,7 @@ Partial Public Class VisionObservationQuestionViewModel
     Public Property VisionObservationQuestionDsc() As String
         '===================================================================================================
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return "(VisionObservationQuestionDsc Value)"
+            If Bootstrapper.IsDesignMode Then Return "(VisionObservationQuestionDsc Value)"
             If ItemModel IsNot Nothing Then
                 Return ItemModel.VisionObservationQuestionDsc
             ElseIf LKVisionObservationQuestionViewModel IsNot Nothing Then
@@ -1271,7 +1271,7 @@ Partial Public Class VisionObservationQuestionViewModel
     Public Property VisionObservationQuestionNo() As Byte
         '===================================================================================================
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return 1
+            If Bootstrapper.IsDesignMode Then Return 1
             If ItemModel IsNot Nothing Then
                 Return ItemModel.VisionObservationQuestionNo
             ElseIf LKVisionObservationQuestionViewModel IsNot Nothing Then
@@ -1332,7 +1332,7 @@ Partial Public Class VisionObservationQuestionViewModel
         '===================================================================================================
         Get
             ' In the designer the placeholder "AB" is returned before any user code runs.
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return "AB"
+            If Bootstrapper.IsDesignMode Then Return "AB"
             ' Order of sources: user code, then the lookup's AbbrvDsc, then an abbreviation built
             ' from DisplayName. The lookup is used only when LKViewModel exists.
             Dim Abbrv As String = GetAbbrv()
@@ -1458,7 +1458,7 @@ Partial Public Class VisionObservationQuestionViewModel
     Public ReadOnly Property VisionObservationCategory_VisionObservationCategoryDsc() As String
         '===================================================================================================
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return "(VisionObservationCategoryDsc Value)"
+            If Bootstrapper.IsDesignMode Then Return "(VisionObservationCategoryDsc Value)"
             ' Every category-derived value reads this lookup row. While it is unset, strings
             ' return Nothing and Byte values return 0.
             Dim LKModel = VisionObservationCategory_VisionObservationCategoryLK
@@ -1504,7 +1504,7 @@ Partial Public Class VisionObservationQuestionViewModel
     Public ReadOnly Property VisionObservationCategory_VisionObservationCategoryNo() As Byte
         '===================================================================================================
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return 1
+            If Bootstrapper.IsDesignMode Then Return 1
             Dim LKModel = VisionObservationCategory_VisionObservationCategoryLK
             ' Return Nothing in a Byte property yields 0, so a missing lookup looks the same as a
             ' category numbered 0.
@@ -1544,7 +1544,7 @@ Partial Public Class VisionObservationQuestionViewModel
     Public ReadOnly Property VisionObservationCategory_CategoryExplanation() As String
         '===================================================================================================
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return "(CategoryExplanation Value)"
+            If Bootstrapper.IsDesignMode Then Return "(CategoryExplanation Value)"
             Dim LKModel = VisionObservationCategory_VisionObservationCategoryLK
             If LKModel Is Nothing Then Return Nothing
             Return LKModel.CategoryExplanation
@@ -1586,7 +1586,7 @@ Partial Public Class VisionObservationQuestionViewModel
     Public ReadOnly Property VisionObservationCategory_NoOfQuestions() As Byte
         '===================================================================================================
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return 1
+            If Bootstrapper.IsDesignMode Then Return 1
             Dim LKModel = VisionObservationCategory_VisionObservationCategoryLK
             ' The category's question count comes from the lookup row. It reads 0 when the row is
             ' missing.
@@ -1626,7 +1626,7 @@ Partial Public Class VisionObservationQuestionViewModel
     Public ReadOnly Property VisionObservationCategory_VisionObservationSection() As Guid
         '===================================================================================================
         Get
-            If Tortenix.Xperios.Core.Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
+            If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Dim LKModel = VisionObservationCategory_VisionObservationCategoryLK
             If LKModel Is Nothing Then Return Nothing
             Return LKModel.VisionObservationSection

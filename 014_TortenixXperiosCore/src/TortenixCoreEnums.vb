@@ -1039,6 +1039,7 @@ Public Class TortenixCoreEnums
         YES_TRUE = Visible
         YesOverride = Visible
         YesVisible = Visible
+        Unspecified = NotSet
     End Enum
 
     Public Enum ViewModeEnum
@@ -1390,6 +1391,101 @@ Public Class TortenixCoreEnums
         vmNormal = ViewMode
         vmView = ViewMode
         WholeRecord = ViewMode
+        SingleItem = ViewMode
+        SingleEdit = EditMode
+        CreateXperios = AddMode
+        ModifyXperios = EditMode
+        Link = ViewMode
+        EditingNewBlank = AddMode
+        AlreadySelected = LookupMode
+        EditMode_Insert = AddMode
+        AutoShowHide = ViewMode
+        FindKey = SearchMode
+        ShowData = ViewMode
+        RecordCard_Edit = EditMode
+        FlexibleDetailView = ViewMode
+        Edit_Form = EditMode
+        IsStandard = ViewMode
+        ViewTransaction = ViewMode
+        Selection = LookupMode
+        EditUI = EditMode
+        Updating = EditMode
+        EditMode_New = AddMode
+        ListForm = ListMode
+        Columnar = ListMode
+        SingleItemView = ViewMode
+        VIEW_MODE_VIEW = ViewMode
+        SearchAndSelect = SearchMode
+        ViewModeBrowseView = ViewMode
+        SearchForm = SearchMode
+        Stated = ViewMode
+        LookupSearch = SearchMode
+        EditSave = EditMode
+        EditUpdate = EditMode
+        ExtractReport = ViewMode
+        CopyNew = AddMode
+        Cancel = ViewMode
+        SearchResult = SearchMode
+        ViewEditadd = AddMode
+        Listing = ListMode
+        InputMode = EditMode
+        Desktop = ViewMode
+        modeEdit = EditMode
+        SearchItem = SearchMode
+        ListItem = ListMode
+        ReadDefault = AddMode
+        ViewValue = ViewMode
+        TortenixCoreModule_Edit = EditMode
+        ReferenceDocumentPrint = ViewMode
+        DropDown = ViewMode
+        XperiosView = ViewMode
+        Edit_ro = EditMode
+        FrmEdit = EditMode
+        ShowAll = ViewMode
+        Template = ViewMode
+        Zoom = LookupMode
+        ZoomContainer = LookupMode
+        Embedded = ViewMode
+        Related = ViewMode
+        QuickAction = ViewMode
+        Self = ViewMode
+        AllRelated = ViewMode
+        EmbeddedGrid = ListMode
+        EmbeddedReport = ViewMode
+        TemplateReport = ViewMode
+        Timeline = ViewMode
+        Calendar = ViewMode
+        AddPage = AddMode
+        DisplayPage = ViewMode
+        EditPage = EditMode
+        SmartSearch = SearchMode
+        UpdateableView = EditMode
+        ShowDetail = ViewMode
+        AddFromZoom = LookupMode
+        DesignView = DesignMode
+        SearchHidden = SearchMode
+        viewset = ViewMode
+        ResultModify = EditMode
+        EditFields = EditMode
+        ModalAdd = AddMode
+        ItemTemplate = ViewMode
+        RecordTemplate = ViewMode
+        TreeItemTemplate = ListMode
+        DetailPopup = EditMode
+        DashboardView = ViewMode
+        Auto = ViewMode
+        Insert_Mode = AddMode
+        Update_Mode = EditMode
+        UpdateExisting = EditMode
+        ForceView = ViewMode
+        Disabled = ViewMode
+        FormWithView = ViewMode
+        ReadRecord = ViewMode
+        DataGrid = ListMode
+        Develop = DesignMode
+        Tabular = ListMode
+        Read_Only_Mode = ViewMode
+        View_DisplayModeOnly = ViewMode
     End Enum
 
     Public Enum NotificationTypeEnum
@@ -1514,6 +1610,7 @@ Public Class TortenixCoreEnums
 
     Public Enum DetailViewModeEnum
         EditDetails = ViewModeEnum.EditMode
+        ReadOnlyForm = ViewModeEnum.ViewMode
     End Enum
 
     Public Enum DetailViewModes
@@ -1529,11 +1626,19 @@ Public Class TortenixCoreEnums
         addnew = ViewModeEnum.AddMode
         Details = ViewModeEnum.ViewMode
         View = ViewModeEnum.ViewMode
+        Existing = ViewModeEnum.ViewMode
     End Enum
 
     Public Enum EditModeEnum
         View = ViewModeEnum.ViewMode
         ViewMode = ViewModeEnum.ViewMode
+        NotSet = ViewModeEnum.ViewMode
+        Normal = ViewModeEnum.ViewMode
+        AddRecord = ViewModeEnum.AddMode
+        EditRecord = ViewModeEnum.EditMode
+        ViewRecord = ViewModeEnum.ViewMode
+        Insert = ViewModeEnum.AddMode
+        Show = ViewModeEnum.ViewMode
     End Enum
 
     Public Enum EditorModeEnum
@@ -1542,6 +1647,10 @@ Public Class TortenixCoreEnums
 
     Public Enum EditViewModeEnum
         ReadView = ViewModeEnum.ViewMode
+        View = ViewModeEnum.ViewMode
+        Create = ViewModeEnum.AddMode
+        Detail = ViewModeEnum.ViewMode
+        [Edit] = ViewModeEnum.EditMode
     End Enum
 
     Public Enum EditViewType
@@ -1560,6 +1669,7 @@ Public Class TortenixCoreEnums
 
     Public Enum EntityViewModeEnum
         ViewFromDB = ViewModeEnum.ViewMode
+        AddMode = ViewModeEnum.AddMode
     End Enum
 
     Public Enum EnumFactory
@@ -1578,6 +1688,10 @@ Public Class TortenixCoreEnums
         LookupView = ViewModeEnum.LookupMode
         Form = ViewModeEnum.ViewMode
         Read = ViewModeEnum.ViewMode
+        View = ViewModeEnum.ViewMode
+        vmViewMode = ViewModeEnum.ViewMode
+        Grid = ViewModeEnum.ListMode
+        Browse = ViewModeEnum.ViewMode
     End Enum
 
     Public Enum eViewMode
@@ -1585,6 +1699,17 @@ Public Class TortenixCoreEnums
         Edit = ViewModeEnum.EditMode
         List = ViewModeEnum.ListMode
         Browse = ViewModeEnum.ViewMode
+        View = ViewModeEnum.ViewMode
+        Create = ViewModeEnum.AddMode
+        Detail = ViewModeEnum.ViewMode
+        Editable = ViewModeEnum.EditMode
+        VSList = ViewModeEnum.ListMode
+        SingleMode = ViewModeEnum.ViewMode
+        Read = ViewModeEnum.ViewMode
+        vmEditing = ViewModeEnum.EditMode
+        Form_View = ViewModeEnum.ViewMode
+        Grid_View = ViewModeEnum.ListMode
+        Lookup = ViewModeEnum.LookupMode
     End Enum
 
     Public Enum ExamSessionApplicantDependantsEnum
@@ -1610,12 +1735,15 @@ Public Class TortenixCoreEnums
     Public Enum formMode
         AddMode = ViewModeEnum.AddMode
         Browse = ViewModeEnum.ViewMode
+        View = ViewModeEnum.ViewMode
     End Enum
 
     Public Enum FormModeEnum
         Add = ViewModeEnum.AddMode
         Browse = ViewModeEnum.ViewMode
         Dsp = ViewModeEnum.ViewMode
+        ViewMode = ViewModeEnum.ViewMode
+        View = ViewModeEnum.ViewMode
     End Enum
 
     Public Enum FormView
@@ -1631,6 +1759,8 @@ Public Class TortenixCoreEnums
         Search = ViewModeEnum.SearchMode
         DisplayMode = ViewModeEnum.ViewMode
         View = ViewModeEnum.ViewMode
+        Search_By_Grouping = ViewModeEnum.SearchMode
+        [ReadOnly] = ViewModeEnum.ViewMode
     End Enum
 
     Public Enum FormViewModeEnum
@@ -1642,6 +1772,7 @@ Public Class TortenixCoreEnums
         Display = ViewModeEnum.ViewMode
         Form = ViewModeEnum.ViewMode
         SingleCard = ViewModeEnum.ViewMode
+        View = ViewModeEnum.ViewMode
     End Enum
 
     Public Enum InvoiceSource
@@ -1671,6 +1802,7 @@ Public Class TortenixCoreEnums
     Public Enum ItemViewMode
         UpdateItem = ViewModeEnum.EditMode
         ListItem = ViewModeEnum.ListMode
+        ViewModeView = ViewModeEnum.ViewMode
     End Enum
 
     Public Enum LedgerCodeAvailabilityEnum
@@ -1712,6 +1844,10 @@ Public Class TortenixCoreEnums
         EditMode = ViewModeEnum.EditMode
         Advanced = ViewModeEnum.ViewMode
         ViewMode = ViewModeEnum.ViewMode
+        Detail = ViewModeEnum.ViewMode
+        None = ViewModeEnum.ViewMode
+        Editing = ViewModeEnum.EditMode
+        View = ViewModeEnum.ViewMode
     End Enum
 
     Public Enum ModelModificationModeEnum
@@ -1727,11 +1863,14 @@ Public Class TortenixCoreEnums
     Public Enum ModelViewMode
         Details = ViewModeEnum.ViewMode
         DisplayOnly = ViewModeEnum.ViewMode
+        List = ViewModeEnum.ListMode
     End Enum
 
     Public Enum ModelViewModeEnum
         Calendar = ViewModeEnum.ViewMode
         Display = ViewModeEnum.ViewMode
+        Read = ViewModeEnum.ViewMode
+        View = ViewModeEnum.ViewMode
     End Enum
 
     Public Enum ModifyEnum
@@ -1750,6 +1889,8 @@ Public Class TortenixCoreEnums
 
     Public Enum PageViewMode
         FlatData = ViewModeEnum.ViewMode
+        ViewExisting = ViewModeEnum.ViewMode
+        List = ViewModeEnum.ListMode
     End Enum
 
     Public Enum PanelItemEnabledEnum
@@ -1797,6 +1938,10 @@ Public Class TortenixCoreEnums
 
     Public Enum RecordCardModeEnum
         NewRecord = ViewModeEnum.AddMode
+        View = ViewModeEnum.ViewMode
+        Create = ViewModeEnum.AddMode
+        [Edit] = ViewModeEnum.EditMode
+        Viewing = ViewModeEnum.ViewMode
     End Enum
 
     Public Enum RecordCardModeType
@@ -1821,6 +1966,7 @@ Public Class TortenixCoreEnums
 
     Public Enum ScreenMode
         FindMode = ViewModeEnum.SearchMode
+        Detail = ViewModeEnum.ViewMode
     End Enum
 
     Public Enum ScreenModeEnum
@@ -1971,10 +2117,13 @@ Public Class TortenixCoreEnums
 
     Public Enum ViewEditModeEnum
         View = ViewModeEnum.ViewMode
+        Browse = ViewModeEnum.ViewMode
     End Enum
 
     Public Enum ViewEnum
         Details = ViewModeEnum.ViewMode
+        TableView = ViewModeEnum.ListMode
+        View = ViewModeEnum.ViewMode
     End Enum
 
     Public Enum ViewMode
@@ -2002,6 +2151,8 @@ Public Class TortenixCoreEnums
         ShowValue = ViewModeEnum.ViewMode
         View = ViewModeEnum.ViewMode
         Viewing = ViewModeEnum.ViewMode
+        Display = ViewModeEnum.ViewMode
+        SinglePage = ViewModeEnum.ViewMode
     End Enum
 
     Public Enum ViewMode_Enum
@@ -2010,6 +2161,7 @@ Public Class TortenixCoreEnums
         Update = ViewModeEnum.EditMode
         DisplayMode = ViewModeEnum.ViewMode
         View = ViewModeEnum.ViewMode
+        ENTEDITMODE = ViewModeEnum.EditMode
     End Enum
 
     Public Enum ViewMode_Use
@@ -2032,10 +2184,20 @@ Public Class TortenixCoreEnums
         List = ViewModeEnum.ListMode
         Send = ViewModeEnum.ViewMode
         View = ViewModeEnum.ViewMode
+        Editing = ViewModeEnum.EditMode
+        record = ViewModeEnum.ViewMode
+        Insert = ViewModeEnum.AddMode
+        Update = ViewModeEnum.EditMode
     End Enum
 
     Public Enum ViewModeEnums
         DesignMode = ViewModeEnum.DesignMode
+        View = ViewModeEnum.ViewMode
+        [Edit] = ViewModeEnum.EditMode
+        NotSet = ViewModeEnum.ViewMode
+        FullInspect = ViewModeEnum.ViewMode
+        FullEdit = ViewModeEnum.EditMode
+        Create = ViewModeEnum.AddMode
     End Enum
 
     Public Enum ViewModelDataChangedEnum
@@ -2048,6 +2210,10 @@ Public Class TortenixCoreEnums
         EditMode = ViewModeEnum.EditMode
         UpdateMode = ViewModeEnum.EditMode
         ReadOnlyMode = ViewModeEnum.ViewMode
+        Create = ViewModeEnum.AddMode
+        Details = ViewModeEnum.ViewMode
+        [Edit] = ViewModeEnum.EditMode
+        Update = ViewModeEnum.EditMode
     End Enum
 
     Public Enum ViewModes
@@ -2065,6 +2231,43 @@ Public Class TortenixCoreEnums
         System = ViewModeEnum.ViewMode
         Table = ViewModeEnum.ViewMode
         View = ViewModeEnum.ViewMode
+        View_Mode = ViewModeEnum.ViewMode
+        Design = ViewModeEnum.DesignMode
+        Browse = ViewModeEnum.ViewMode
+        Show = ViewModeEnum.ViewMode
+        Item = ViewModeEnum.ViewMode
+        List = ViewModeEnum.ListMode
+        Full = ViewModeEnum.ViewMode
+        Create = ViewModeEnum.AddMode
+        Display = ViewModeEnum.ViewMode
+        Standard = ViewModeEnum.ViewMode
+        Header = ViewModeEnum.ViewMode
+        Data = ViewModeEnum.ViewMode
+        Update = ViewModeEnum.EditMode
+        Detail = ViewModeEnum.ViewMode
+        EditInline = ViewModeEnum.EditMode
+        EditPopup = ViewModeEnum.EditMode
+        BrowseMode = ViewModeEnum.ViewMode
+        NewMode = ViewModeEnum.AddMode
+        DeleteMode = ViewModeEnum.DeleteMode
+        InsertMode = ViewModeEnum.AddMode
+        UpdateMode = ViewModeEnum.EditMode
+        DefaultView = ViewModeEnum.ViewMode
+        ViewMode = ViewModeEnum.ViewMode
+        Amendview = ViewModeEnum.EditMode
+        Createview = ViewModeEnum.AddMode
+        Deleteview = ViewModeEnum.DeleteMode
+        Readview = ViewModeEnum.ViewMode
+        Dataview = ViewModeEnum.ViewMode
+        eView = ViewModeEnum.ViewMode
+        SingleRecord = ViewModeEnum.ViewMode
+        Card = ViewModeEnum.ViewMode
+        Branch = ViewModeEnum.ViewMode
+        Editing = ViewModeEnum.EditMode
+        LookupView = ViewModeEnum.LookupMode
+        Add = ViewModeEnum.AddMode
+        [Delete] = ViewModeEnum.DeleteMode
+        Clone = ViewModeEnum.AddMode
     End Enum
 
     Public Enum ViewModesEnum
@@ -2073,6 +2276,7 @@ Public Class TortenixCoreEnums
         En_FilterSearch = ViewModeEnum.SearchMode
         En_View = ViewModeEnum.ViewMode
         Normal = ViewModeEnum.ViewMode
+        List = ViewModeEnum.ListMode
     End Enum
 
     Public Enum ViewModeSpec
@@ -2086,6 +2290,8 @@ Public Class TortenixCoreEnums
         ReadWrite = ViewModeEnum.ViewMode
         Undefined = ViewModeEnum.ViewMode
         View = ViewModeEnum.ViewMode
+        Read = ViewModeEnum.ViewMode
+        None = ViewModeEnum.ViewMode
     End Enum
 
     Public Enum ViewScope
@@ -2102,6 +2308,7 @@ Public Class TortenixCoreEnums
 
     Public Enum VMViewMode
         [Readonly] = ViewModeEnum.ViewMode
+        ViewOnly = ViewModeEnum.ViewMode
     End Enum
 
     Public Enum VSViewModeEnum
@@ -2137,6 +2344,8 @@ Public Class TortenixCoreEnums
         Edit = ViewModeEnum.EditMode
         EditMode = ViewModeEnum.EditMode
         DetailView = ViewModeEnum.ViewMode
+        Inquire = ViewModeEnum.ViewMode
+        FullDetails = ViewModeEnum.ViewMode
     End Enum
 
     Public Enum XperiosViewModeEnum
@@ -2145,6 +2354,8 @@ Public Class TortenixCoreEnums
         Normal = ViewModeEnum.ViewMode
         [ReadOnly] = ViewModeEnum.ViewMode
         View = ViewModeEnum.ViewMode
+        Railview = ViewModeEnum.ViewMode
+        BrowsingMode = ViewModeEnum.ViewMode
     End Enum
 
     Public Enum XperiosViewModes

@@ -14,7 +14,7 @@ Partial Public Interface ILKBaseViewModel
 
   Property ObjectState As DataEnums.ObjectStateEnum
 
-  Sub LookupChanged(ByVal PropertyName As String)
+  Sub LookupChanged(Optional ByVal PropertyName As String = "")
 
   Sub ItemClicked()
 

@@ -11,6 +11,7 @@ Partial Public Interface IListModifyItemBaseViewModel
   Function GetItemAsync(Optional ByVal IncludeDependantsMask As Integer = Nothing) As Task(Of ServerReplyContext)
 
   Property LKViewModel As ILKBaseViewModel
+  Property ID As Guid
 
   ''' <summary>
   ''' BeforeGetItem is synchronous, while the after-load, linked-table and update hooks are

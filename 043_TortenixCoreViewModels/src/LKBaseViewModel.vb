@@ -59,7 +59,7 @@ Partial Public MustInherit Class LKBaseViewModel
     ''' <summary>
     ''' Raises change notification for the named property without altering any value.
     ''' </summary>
-    Public Sub LookupChanged(PropertyName As String) Implements ILKBaseViewModel.LookupChanged
+    Public Sub LookupChanged(Optional PropertyName As String = "") Implements ILKBaseViewModel.LookupChanged
         RaisePropertyChanged(PropertyName)
     End Sub
 

@@ -1113,6 +1113,20 @@ Public Class ListBaseViewModelCollection(Of T As {Class, IListItemBaseViewModel}
 
         Await SetCurrentListItemAsync(SelectedItem)
     End Function
+    ''' <summary>V5's hook of the same change; runs first in CurrentListViewModelChangedAsync.</summary>
+    Public Overridable Sub CurrentListViewModelChanged()
+    End Sub
+
+    ''' <summary>
+    ''' V5's selection call. V5 passes -1 or -2 (no particular item) and means the first item
+    ''' ("Set the first item in the list as the currently selected list item"); an index of the
+    ''' filtered list selects that item.
+    ''' </summary>
+    Public Sub SetSelected(Optional intSelectedIndex As Integer = -1, Optional selectFirst As Boolean = False)
+        Dim Item As T = If(intSelectedIndex >= 0, VmFilteredList?.ElementAtOrDefault(intSelectedIndex), Nothing)
+        Dim Done = If(Item Is Nothing, SetCurrentListItemAsync(DataEnums.SetCurrentRecordEnum.First), SetCurrentListItemAsync(Item))
+    End Sub
+
     ''' <summary>
     ''' Applies immediately, bypassing the debounce, and replaces any multiple selection with
     ''' just this item. SelectedDataItem ignores Nothing, so clearing the selection leaves its
@@ -1172,6 +1186,7 @@ Public Class ListBaseViewModelCollection(Of T As {Class, IListItemBaseViewModel}
     ''' on.
     ''' </summary>
     Public Overridable Async Function CurrentListViewModelChangedAsync(value As T) As Task(Of Boolean)
+        CurrentListViewModelChanged()
         If RefreshToolBarOnSelectionChanged Then
             ToolbarCoordinator.RefreshToolbarInline()
         End If

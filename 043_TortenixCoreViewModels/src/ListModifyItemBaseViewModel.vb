@@ -5,6 +5,9 @@ Partial Public MustInherit Class ListModifyItemBaseViewModel
 
     Protected Friend LookupsLoaded As Boolean
 
+    ''' <summary>Key of the item that GetItem reads (V5 items set it before the read).</summary>
+    Public Property ID As Guid Implements IListModifyItemBaseViewModel.ID
+
 #Region "Overrides for LookupViewModel"
     Private m_LKViewModel As ILKBaseViewModel
 
@@ -99,7 +102,7 @@ Partial Public MustInherit Class ListModifyItemBaseViewModel
     ''' <summary>Gets the item.</summary>
     ''' <param name="IncludeDependantsMask">The Inclusion mask. See <see cref="ClassTypeEnum"/> for details of the values.</param>
     ''' <returns></returns>
-    ' Each V5 name below and its Async twin are one method: an item overrides one of the two, and
+    ' Each V5 name below (and AfterUpdateUserCode, BeforeUpdateUserCode, AfterGetItem) and its Async twin are one method: an item overrides one of the two, and
     ' the Async one calls the V5 one only where an item overrides that.
     Public Overridable Function GetItem(Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
         Return GetItemAsync(IncludeDependantsMask)
@@ -145,7 +148,11 @@ Partial Public MustInherit Class ListModifyItemBaseViewModel
     End Function
 
     ''' <returns>ServerReplyContext</returns>
+    Public Overridable Function AfterUpdateUserCode() As Task(Of ServerReplyContext)
+        Return Task.FromResult(New ServerReplyContext)
+    End Function
     Public Overridable Async Function AfterUpdateUserCodeAsync() As Task(Of ServerReplyContext) Implements IListModifyItemBaseViewModel.AfterUpdateUserCodeAsync
+        If IsOverridden(GetType(ListModifyItemBaseViewModel), "AfterUpdateUserCode") Then Return Await AfterUpdateUserCode()
         Return Await Task.Run(Function() New ServerReplyContext)
     End Function
 
@@ -154,7 +161,11 @@ Partial Public MustInherit Class ListModifyItemBaseViewModel
         Return Await Task.FromResult(New ServerReplyContext)
     End Function
 
+    Public Overridable Function BeforeUpdateUserCode() As Task(Of ServerReplyContext)
+        Return Task.FromResult(New ServerReplyContext)
+    End Function
     Public Overridable Async Function BeforeUpdateUserCodeAsync() As Task(Of ServerReplyContext) Implements IListModifyItemBaseViewModel.BeforeUpdateUserCodeAsync
+        If IsOverridden(GetType(ListModifyItemBaseViewModel), "BeforeUpdateUserCode") Then Return Await BeforeUpdateUserCode()
         Return Await Task.Run(Function() New ServerReplyContext)
     End Function
 
@@ -162,7 +173,10 @@ Partial Public MustInherit Class ListModifyItemBaseViewModel
         Return Await Task.FromResult(New ServerReplyContext)
     End Function
 
+    Public Overridable Sub AfterGetItem()
+    End Sub
     Public Overridable Async Function AfterGetItemAsync() As Task(Of ServerReplyContext) Implements IListModifyItemBaseViewModel.AfterGetItemAsync
+        AfterGetItem()
         Return Await Task.FromResult(New ServerReplyContext)
     End Function
 

@@ -599,6 +599,31 @@ Partial Public MustInherit Class UpdateableViewModel
   End Function
 
   ''' <summary>
+  ''' Tells the user if a RecordCard Update is Required, and implements the users selection
+  ''' Updates Record Card if Modified, RecordCard is Pin Locked or the User Chooses Save
+  ''' Override to add details relating to a particular RecordCard and also for the calling of the particular SaveThisItem method or Procedure 
+  ''' </summary>
+  Public Function UpdateRequired() As Boolean
+    Dim Response As Integer
+
+    If Modified Then
+      Response = Question("Update Required to " & ItemTypeDsc & " Record Card", "Would you like to save changes?", True)
+
+      ' A response of -1 cancels and returns False. A response of 1 saves. Any other
+      ' response carries on without saving. An unmodified card always returns True.
+      If Response = -1 Then Return False
+
+      If Response = 1 Then
+        SaveDataAsync()
+        Return True
+      End If
+    End If
+
+    Return True
+
+  End Function
+
+  ''' <summary>
   ''' Asks whether to save a modified screen: Cancel (-1) returns False, Yes (1) saves and returns
   ''' whether the save succeeded, No carries on without saving. An unmodified screen returns True.
   ''' </summary>

@@ -1,0 +1,41 @@
+' The foreign-key lookups this class reads (FK_EntityLK), in the pattern of the generated ones
+' beside them: the entry of the lookup list, or the loaded entry, whose ID is the key.
+Partial Public Class ContactActivityItemViewModel
+
+    Public Property ContactID_ContactLK As LKContactViewModel
+        Get
+            Return m_ContactID_ContactLK
+        End Get
+        Set(value As LKContactViewModel)
+            ' Setting Nothing clears the cached entry and leaves ContactID as it is.
+            m_ContactID_ContactLK = value
+            If m_ContactID_ContactLK IsNot Nothing AndAlso ContactID <> m_ContactID_ContactLK.ID Then
+                ContactID = m_ContactID_ContactLK.ID
+                If Attached Then
+                    ParentCollection.Modified = True
+                Else
+                    Modified = True
+                End If
+            End If
+        End Set
+    End Property
+
+    Public Property Recipient_ContactLK As LKContactViewModel
+        Get
+            Return m_Recipient_ContactLK
+        End Get
+        Set(value As LKContactViewModel)
+            ' Setting Nothing clears the cached entry and leaves Recipient as it is.
+            m_Recipient_ContactLK = value
+            If m_Recipient_ContactLK IsNot Nothing AndAlso (Recipient Is Nothing OrElse Recipient <> m_Recipient_ContactLK.ID) Then
+                Recipient = m_Recipient_ContactLK.ID
+                If Attached Then
+                    ParentCollection.Modified = True
+                Else
+                    Modified = True
+                End If
+            End If
+        End Set
+    End Property
+
+End Class

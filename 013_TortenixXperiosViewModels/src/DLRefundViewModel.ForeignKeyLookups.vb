@@ -1,0 +1,7 @@
+' The foreign-key lookups this class reads (FK_EntityLK), in the pattern of the generated ones
+' beside them: the entry of the lookup list, or the loaded entry, whose ID is the key.
+Partial Public Class DLRefundViewModel
+
+    Private m_CreatedBy_UserLK As LKUserViewModel
+
+End Class

@@ -1,0 +1,61 @@
+' The foreign-key lookups this class reads (FK_EntityLK), in the pattern of the generated ones
+' beside them: the entry of the lookup list, or the loaded entry, whose ID is the key.
+Partial Public Class ExamSessionSubjectViewModel
+
+    Public Property ExamSession_ExamSessionLK As LKExamSessionViewModel
+        Get
+            If ExamSessionLK Is Nothing Then Return Nothing
+            ' The cached entry is kept while its ID equals ExamSession; otherwise the list is searched again.
+            If m_ExamSession_ExamSessionLK Is Nothing OrElse m_ExamSession_ExamSessionLK.ID <> ExamSession Then
+                For Each lookupItem As LKExamSessionViewModel In ExamSessionLK
+                    If lookupItem.ID = ExamSession Then
+                        m_ExamSession_ExamSessionLK = lookupItem
+                        Exit For
+                    End If
+                Next
+            End If
+            Return m_ExamSession_ExamSessionLK
+        End Get
+        Set(value As LKExamSessionViewModel)
+            ' Setting Nothing clears the cached entry and leaves ExamSession as it is.
+            m_ExamSession_ExamSessionLK = value
+            If m_ExamSession_ExamSessionLK IsNot Nothing AndAlso ExamSession <> m_ExamSession_ExamSessionLK.ID Then
+                ExamSession = m_ExamSession_ExamSessionLK.ID
+                If Attached Then
+                    ParentCollection.Modified = True
+                Else
+                    Modified = True
+                End If
+            End If
+        End Set
+    End Property
+
+    Public Property Subject_SubjectLK As LKSubjectViewModel
+        Get
+            If SubjectLK Is Nothing Then Return Nothing
+            ' The cached entry is kept while its ID equals Subject; otherwise the list is searched again.
+            If m_Subject_SubjectLK Is Nothing OrElse m_Subject_SubjectLK.ID <> Subject Then
+                For Each lookupItem As LKSubjectViewModel In SubjectLK
+                    If lookupItem.ID = Subject Then
+                        m_Subject_SubjectLK = lookupItem
+                        Exit For
+                    End If
+                Next
+            End If
+            Return m_Subject_SubjectLK
+        End Get
+        Set(value As LKSubjectViewModel)
+            ' Setting Nothing clears the cached entry and leaves Subject as it is.
+            m_Subject_SubjectLK = value
+            If m_Subject_SubjectLK IsNot Nothing AndAlso Subject <> m_Subject_SubjectLK.ID Then
+                Subject = m_Subject_SubjectLK.ID
+                If Attached Then
+                    ParentCollection.Modified = True
+                Else
+                    Modified = True
+                End If
+            End If
+        End Set
+    End Property
+
+End Class

@@ -1,0 +1,33 @@
+' The foreign-key lookups this class reads (FK_EntityLK), in the pattern of the generated ones
+' beside them: the entry of the lookup list, or the loaded entry, whose ID is the key.
+Partial Public Class StudyItemViewModel
+
+    Public Property LedgerCode_LedgerCodeLK As LKLedgerCodeViewModel
+        Get
+            If LedgerCodeLK Is Nothing Then Return Nothing
+            ' The cached entry is kept while its ID equals LedgerCode; otherwise the list is searched again.
+            If m_LedgerCode_LedgerCodeLK Is Nothing OrElse m_LedgerCode_LedgerCodeLK.ID <> LedgerCode Then
+                For Each lookupItem As LKLedgerCodeViewModel In LedgerCodeLK
+                    If lookupItem.ID = LedgerCode Then
+                        m_LedgerCode_LedgerCodeLK = lookupItem
+                        Exit For
+                    End If
+                Next
+            End If
+            Return m_LedgerCode_LedgerCodeLK
+        End Get
+        Set(value As LKLedgerCodeViewModel)
+            ' Setting Nothing clears the cached entry and leaves LedgerCode as it is.
+            m_LedgerCode_LedgerCodeLK = value
+            If m_LedgerCode_LedgerCodeLK IsNot Nothing AndAlso LedgerCode <> m_LedgerCode_LedgerCodeLK.ID Then
+                LedgerCode = m_LedgerCode_LedgerCodeLK.ID
+                If Attached Then
+                    ParentCollection.Modified = True
+                Else
+                    Modified = True
+                End If
+            End If
+        End Set
+    End Property
+
+End Class
