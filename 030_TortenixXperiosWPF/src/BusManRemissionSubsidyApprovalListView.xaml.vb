@@ -4,7 +4,7 @@ Imports Tortenix.Core.WPF
 ''' Its markup declares no child content; only the base view type is set.
 ''' </summary>
 Public Class BusManRemissionSubsidyApprovalListView
-    Inherits UserControlBaseView
+    Inherits Tortenix.Core.WPF.UserControlBaseView
 
     Public Sub New()
 

@@ -14,7 +14,7 @@ Imports System.Windows.Threading
 ''' </summary>
 Public Class ExcelManager
     Implements INotifyPropertyChanged
-    Implements ViewModels.IExcelManager
+    Implements Tortenix.Core.ViewModels.IExcelManager
 
     Private Property Filename As String = ""
 
@@ -92,7 +92,7 @@ Public Class ExcelManager
         End Using
     End Function
 
-    Public Function GetGridData(DataContext As ViewModels.IExcelViewModel) As List(Of DataRow) Implements IExcelManager.GetGridData
+    Public Function GetGridData(DataContext As Tortenix.Core.ViewModels.IExcelViewModel) As List(Of DataRow) Implements IExcelManager.GetGridData
         Dim lResult As New List(Of DataRow)
         Try
 
@@ -129,7 +129,7 @@ Public Class ExcelManager
         Return lResult
     End Function
 
-    Public Sub ExportGridToExcel(DataContext As ViewModels.IExcelViewModel) Implements IExcelManager.ExportGridToExcel
+    Public Sub ExportGridToExcel(DataContext As Tortenix.Core.ViewModels.IExcelViewModel) Implements IExcelManager.ExportGridToExcel
         If Application.Current.Dispatcher.CheckAccess() Then
             ' The progress counter starts from zero for each export.
             DataContext.CurrentExportRecord = 0

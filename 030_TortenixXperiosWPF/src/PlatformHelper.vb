@@ -266,6 +266,106 @@ Public Class PlatformHelper
         System.Windows.Application.Current.Dispatcher.Invoke(Sub() Action())
     End Sub
 
+    ''' <summary>
+    ''' The form the V5 start calls. This helper serves Xperios, whose settings file LoadConfig() reads.
+    ''' </summary>
+    Public Sub LoadConfig(ProductName As String) Implements IPlatformHelper.LoadConfig
+        LoadConfig()
+    End Sub
+
+    Public Function GetImageSource(MediaFile As Object) As Object Implements IPlatformHelper.GetImageSource
+        Throw New NotImplementedException
+    End Function
+
+    Public Function GetImageStream(mediaFile As Object) As Object Implements IPlatformHelper.GetImageStream
+        Throw New NotImplementedException
+    End Function
+
+    ''' <summary>
+    ''' Lets the user pick a picture file. Nothing when the dialog is cancelled.
+    ''' </summary>
+    Public Function GetImageFromStorageAsync() As Task(Of StorageFile) Implements IPlatformHelper.GetImageFromStorageAsync
+        Dim dlg As New Microsoft.Win32.OpenFileDialog With {.Filter = "Images|*.jpg;*.jpeg;*.png;*.bmp;*.gif"}
+        If Not dlg.ShowDialog() Then Return Task.FromResult(Of StorageFile)(Nothing)
+        Dim Extension = Path.GetExtension(dlg.FileName).TrimStart("."c).ToLower
+        Return Task.FromResult(New StorageFile With {.FileType = Extension, .ContentType = "image/" & If(Extension = "jpg", "jpeg", Extension), .Content = File.ReadAllBytes(dlg.FileName)})
+    End Function
+
+    ''' <summary>
+    ''' The desktop has no camera to take a picture with, so this answers as a cancelled capture does.
+    ''' </summary>
+    Public Function TakePictureAsync() As Task(Of Byte()) Implements IPlatformHelper.TakePictureAsync
+        Return Task.FromResult(Of Byte())(Nothing)
+    End Function
+
+    ''' <summary>
+    ''' Scales the picture down so that its JPEG comes to about 100000 bytes, the size above which callers resize.
+    ''' </summary>
+    Public Function ResizeImageAsync(Image() As Byte) As Task(Of Byte()) Implements IPlatformHelper.ResizeImageAsync
+        Dim Source = BitmapFrame.Create(New MemoryStream(Image), BitmapCreateOptions.None, BitmapCacheOption.OnLoad)
+        Dim Scale = Math.Sqrt(100000 / Image.Length)
+        Dim Encoder As New JpegBitmapEncoder With {.QualityLevel = 90}
+        Encoder.Frames.Add(BitmapFrame.Create(New TransformedBitmap(Source, New ScaleTransform(Scale, Scale))))
+        Using Result As New MemoryStream
+            Encoder.Save(Result)
+            Return Task.FromResult(Result.ToArray)
+        End Using
+    End Function
+
+    Public Function GetImageSourceFromPathGeomentry(Background As StandardColoursEnum, Path As String, Optional Width As Integer = 35, Optional Height As Integer = 35, Optional Scale As Single = 1) As Object Implements IPlatformHelper.GetImageSourceFromPathGeomentry
+        Return GetPathImage(ResourceHelper.GetStdColourBrush(Background), Path, Width, Height, Scale)
+    End Function
+
+    Public Function GetImageSourceFromPathGeomentry(Path As String, Optional Width As Integer = 35, Optional Height As Integer = 35, Optional Scale As Single = 1) As Object Implements IPlatformHelper.GetImageSourceFromPathGeomentry
+        Return GetPathImage(Brushes.Transparent, Path, Width, Height, Scale)
+    End Function
+
+    ''' <summary>
+    ''' Draws the path markup in black, scaled, on a Width by Height background.
+    ''' </summary>
+    Private Function GetPathImage(Background As Brush, PathData As String, Width As Integer, Height As Integer, Scale As Single) As ImageSource
+        Dim Drawing As New DrawingGroup
+        Drawing.Children.Add(New GeometryDrawing(Background, Nothing, New RectangleGeometry(New Rect(0, 0, Width, Height))))
+        Dim Icon = Geometry.Parse(PathData)
+        Icon.Transform = New ScaleTransform(Scale, Scale)
+        Drawing.Children.Add(New GeometryDrawing(Brushes.Black, Nothing, Icon))
+        Dim Image As New DrawingImage(Drawing)
+        Image.Freeze()
+        Return Image
+    End Function
+
+    Public Function GetStdColour(StandardColour As StandardColoursEnum) As Object Implements IPlatformHelper.GetStdColour
+        Return ResourceHelper.GetStdColourBrush(StandardColour)
+    End Function
+
+    ''' <summary>
+    ''' Images of Tortenix.Core.WPF, the assembly of the shared dialogs and themes.
+    ''' </summary>
+    Public Function GetCoreResourceImage(ResourceName As String) As Object Implements IPlatformHelper.GetCoreResourceImage
+        Dim BitmapImage As New BitmapImage
+        Dim assembly = GetType(winShowInformation).Assembly
+        Using imageStream As Stream = assembly.GetManifestResourceStream(assembly.GetName.Name & "." & ResourceName)
+            BitmapImage.BeginInit()
+            BitmapImage.StreamSource = imageStream
+            BitmapImage.CacheOption = BitmapCacheOption.OnLoad
+            BitmapImage.EndInit()
+            BitmapImage.Freeze()
+        End Using
+        Return BitmapImage
+    End Function
+
+    Public Function GetZendevioAuthentication() As Object Implements IPlatformHelper.GetZendevioAuthentication
+        Return Bootstrapper.ZendevioAuthentication
+    End Function
+
+    Public Function GetTextFromScannerResult(Result As Object) As String Implements IPlatformHelper.GetTextFromScannerResult
+        Throw New NotImplementedException
+    End Function
+
+    Public Function IsNetworkAvailable() As Boolean Implements IPlatformHelper.IsNetworkAvailable
+        Return System.Net.NetworkInformation.NetworkInterface.GetIsNetworkAvailable
+    End Function
+
     Public Sub WPF_ClipboardSave(Data As Object)
         Try
             ' The clipboard is only touched from the UI thread. Other threads re-enter this method

@@ -4,7 +4,7 @@ Imports Tortenix.Core.WPF
 ''' Grid QuerySelect in row 1 is empty in markup; row 0 keeps a fixed 40-unit strip.
 ''' </summary>
 Public Class QuerySelectorView
-    Inherits UserControlBaseView
+    Inherits Tortenix.Core.WPF.UserControlBaseView
 
     Public Sub New()
 

@@ -5,7 +5,7 @@ Imports Tortenix.Xperios.ViewModels
 ''' </summary>
 Public Class SpreadsheetViewModel
     Inherits BaseViewModel
-    Implements ViewModels.ISpreadsheetViewModel
+    Implements Tortenix.Core.ViewModels.ISpreadsheetViewModel
 
 
     Private m_FileName As String

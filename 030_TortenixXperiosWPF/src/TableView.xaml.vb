@@ -2,6 +2,6 @@
 ''' Code-behind adds nothing; its markup defines only an empty grid named Tab0_Col0.
 ''' </summary>
 Public Class TableView
-    Inherits Core.WPF.UserControlBaseView
+    Inherits Tortenix.Core.WPF.UserControlBaseView
 
 End Class

@@ -14,27 +14,27 @@ Public Class TortenixPanelItem
     ''' The default is NoEnable. The grow step never restores such an item, and only the last-resort
     ''' overflow loop can collapse it.
     ''' </summary>
-    Public Shared ReadOnly EnabledProperty As DependencyProperty = DependencyProperty.Register("Enabled", GetType(ViewModels.TortenixCoreEnums.PanelItemEnabledEnum), GetType(TortenixPanelItem), New FrameworkPropertyMetadata(ViewModels.TortenixCoreEnums.PanelItemEnabledEnum.NoEnable, AddressOf EnabledChanged))
+    Public Shared ReadOnly EnabledProperty As DependencyProperty = DependencyProperty.Register("Enabled", GetType(Tortenix.Core.ViewModels.TortenixCoreEnums.PanelItemEnabledEnum), GetType(TortenixPanelItem), New FrameworkPropertyMetadata(Tortenix.Core.ViewModels.TortenixCoreEnums.PanelItemEnabledEnum.NoEnable, AddressOf EnabledChanged))
 
-    Public Property Enabled As ViewModels.TortenixCoreEnums.PanelItemEnabledEnum
+    Public Property Enabled As Tortenix.Core.ViewModels.TortenixCoreEnums.PanelItemEnabledEnum
         Get
             Return GetValue(EnabledProperty)
         End Get
-        Set(value As ViewModels.TortenixCoreEnums.PanelItemEnabledEnum)
+        Set(value As Tortenix.Core.ViewModels.TortenixCoreEnums.PanelItemEnabledEnum)
             SetValue(EnabledProperty, value)
         End Set
     End Property
     Private Shared Sub EnabledChanged(ByVal d As DependencyObject, ByVal e As DependencyPropertyChangedEventArgs)
         Dim ctl = CType(d, TortenixPanelItem)
-        ctl.OnEnabledChanged(CType(e.OldValue, ViewModels.TortenixCoreEnums.PanelItemEnabledEnum), DirectCast(ctl.Enabled, ViewModels.TortenixCoreEnums.PanelItemEnabledEnum))
+        ctl.OnEnabledChanged(CType(e.OldValue, Tortenix.Core.ViewModels.TortenixCoreEnums.PanelItemEnabledEnum), DirectCast(ctl.Enabled, Tortenix.Core.ViewModels.TortenixCoreEnums.PanelItemEnabledEnum))
     End Sub
-    Protected Sub OnEnabledChanged(OldValue As ViewModels.TortenixCoreEnums.PanelItemEnabledEnum, NewValue As ViewModels.TortenixCoreEnums.PanelItemEnabledEnum)
+    Protected Sub OnEnabledChanged(OldValue As Tortenix.Core.ViewModels.TortenixCoreEnums.PanelItemEnabledEnum, NewValue As Tortenix.Core.ViewModels.TortenixCoreEnums.PanelItemEnabledEnum)
         ' SetParent must have run first. Each change adds one one-shot subscription, so two
         ' changes before a layout pass cause two layout updates.
         AddHandler Me.parentPanel.LayoutUpdated, AddressOf OnLayoutChanged
         ' EnabledOnStartup items start collapsed. Any other value shows the item, even one the
         ' panel had collapsed.
-        If NewValue = ViewModels.TortenixCoreEnums.PanelItemEnabledEnum.EnabledOnStartup Then
+        If NewValue = Tortenix.Core.ViewModels.TortenixCoreEnums.PanelItemEnabledEnum.EnabledOnStartup Then
             Me.Visibility = Visibility.Collapsed
         Else
             Me.Visibility = Visibility.Visible

@@ -4,7 +4,7 @@ Imports System.Windows.Documents
 Imports System.Windows
 Imports System.Windows.Controls.Primitives
 Imports System.Windows.Media.Drawing
-Imports Tortenix.Xperios.ViewModels.TortenixCoreEnums
+Imports Tortenix.Core.ViewModels.TortenixCoreEnums
 Imports System.Runtime.InteropServices
 Imports Infragistics.Windows.Controls
 Imports Infragistics.Windows.Editors
@@ -16,11 +16,11 @@ Imports Tortenix.Xperios.Core
 ''' <summary>
 ''' Supplies text measurements to view models through IVisualFactory.
 ''' </summary>
-Public Class VisualFactory : Implements Tortenix.Xperios.ViewModels.IVisualFactory
+Public Class VisualFactory : Implements Tortenix.Core.ViewModels.IVisualFactory
 
     <Obsolete>
-    Public Function GetTextSize(Text As String, ByVal FontFamilyName As String, ByVal Fontsize As Int16, FontStyle As Tortenix.Xperios.ViewModels.TortenixCoreEnums.FontStyleEnum, FontWeight As TortenixCoreEnums.FontWeightEnum) As Tortenix.Xperios.ViewModels.VisualSize _
-        Implements Tortenix.Xperios.ViewModels.IVisualFactory.GetTextSize
+    Public Function GetTextSize(Text As String, ByVal FontFamilyName As String, ByVal Fontsize As Int16, FontStyle As Tortenix.Core.ViewModels.TortenixCoreEnums.FontStyleEnum, FontWeight As TortenixCoreEnums.FontWeightEnum) As Tortenix.Core.ViewModels.VisualSize _
+        Implements Tortenix.Core.ViewModels.IVisualFactory.GetTextSize
         Dim WPFFontFamily As New FontFamily(FontFamilyName)
         Dim WPFFontStyle As FontStyle
         WPFFontStyle = New FontStyle

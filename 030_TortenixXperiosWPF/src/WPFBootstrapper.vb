@@ -6,7 +6,7 @@ Imports System.ComponentModel
 Imports Tortenix.Xperios.Core
 
 Public Class WPFBootstrapper
-    Inherits Tortenix.Xperios.ViewModels.Bootstrapper
+    Inherits Tortenix.Core.ViewModels.Bootstrapper
     Private KeyboardInput As KeyboardInput
     Private MouseAction As MouseAction
     Public ReadOnly Property MainWindow As System.Windows.Window

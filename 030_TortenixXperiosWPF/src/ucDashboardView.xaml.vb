@@ -3,7 +3,7 @@ Imports Tortenix.Core.ViewModels
 Imports Tortenix.Core.WPF
 
 
-Public Class ucDashboardView : Inherits UserControlBaseView
+Public Class ucDashboardView : Inherits Tortenix.Core.WPF.UserControlBaseView
     Implements IContentContainerView
     Implements IDisposable
     Implements IDisplayPanelChild

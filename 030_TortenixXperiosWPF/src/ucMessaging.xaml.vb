@@ -5,7 +5,7 @@ Imports Tortenix.Core.WPF
 Imports Tortenix.Xperios.ViewModels
 
 Public Class ucMessaging
-    Inherits UserControlBaseView
+    Inherits Tortenix.Core.WPF.UserControlBaseView
     Private Const VideoCallContainerId As String = "videoCallContainer"
 
     Public Sub New()

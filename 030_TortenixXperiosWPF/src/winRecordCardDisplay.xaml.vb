@@ -3,7 +3,7 @@ Imports Tortenix.Core.ViewModels
 Imports Tortenix.Core.WPF
 
 Public Class winRecordCardDisplay
-    Inherits WindowBase
+    Inherits Tortenix.Core.WPF.WindowBase
 
 
     Public Sub New()

@@ -2,7 +2,7 @@
 ''' A back door to the BaseViewModelGetTextString
 ''' </summary>
 ''' <remarks>Needed for GetTextString to work</remarks> 
-Module Language
+Public Module Language
 	''' <summary>
 	''' The actual language string walker
 	''' </summary>
