@@ -6,6 +6,13 @@ Public Class NotifyingList(Of [T]) : Inherits List(Of [T])
     Public Event ListCleared()
     Public Property Name As String = ""
 
+    ''' <summary>V5 hands its lists a new ObservableCollection; the list takes its items.</summary>
+    Public Shared Widening Operator CType(Items As System.Collections.ObjectModel.ObservableCollection(Of [T])) As NotifyingList(Of [T])
+        Dim List As New NotifyingList(Of [T])
+        If Items IsNot Nothing Then List.AddRange(Items)
+        Return List
+    End Operator
+
     ''' <summary>
     ''' Hides List.Add only by signature, so adds made through a List(Of T) or IList reference
     ''' raise no event.
