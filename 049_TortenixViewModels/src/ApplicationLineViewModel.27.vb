@@ -12,7 +12,7 @@ Imports Tortenix.Models
 Imports Zendevio.Classes
 
 Partial Public Class ApplicationLineViewModel
-    Inherits ListModifyItemBaseViewModel(Of ApplicationLineProxy, ApplicationLineModel)
+    Inherits ListModifyItemBaseViewModel
 
 
     ''' <summary>

@@ -13,7 +13,7 @@ Imports Zendevio.ViewModels
 
 <System.Diagnostics.CodeAnalysis.SuppressMessage("Microsoft.Microsoft.CodeAnalysis.VisualBasic.Analyzers.MicrosoftCodeAnalysisVisualBasicAnalyzers", "CA1001")>
 Partial Public Class BudgetHoldingViewModel
-    Inherits ListModifyItemBaseViewModel(Of BudgetHoldingModel)
+    Inherits ListModifyItemBaseViewModel
 
 	'''<summary>
 	'''Get a reference to the parent collection view model

@@ -65,7 +65,7 @@ Public Class CampaignStageViewModelCollection
     End If
 
     'Select The First Item...
-    If vmList.Count > 0 Then SetSelected(ID:=-1, selectFirst:=True)
+    If vmList.Count > 0 Then SetSelected(intSelectedIndex:=-1, selectFirst:=True)
 
   End Sub
 
@@ -81,7 +81,7 @@ Public Class CampaignStageViewModelCollection
     Next
 
     'Select The First Item...
-    If vmList.Count > 0 Then SetSelected(ID:=-1, selectFirst:=True)
+    If vmList.Count > 0 Then SetSelected(intSelectedIndex:=-1, selectFirst:=True)
 
     RaisePropertyChanged("vmList")
     RaisePropertyChanged("vmFilteredList")

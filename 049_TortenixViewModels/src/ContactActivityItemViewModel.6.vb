@@ -6,7 +6,7 @@ Imports Tortenix.Models
 
 
 Partial Public Class ContactActivityItemViewModel
-    Inherits ListModifyItemBaseViewModel(Of ContactActivityItemModel)
+    Inherits ListModifyItemBaseViewModel
 
     Private Async Sub ReadSubstitutionValues()
 

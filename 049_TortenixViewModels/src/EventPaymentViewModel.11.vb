@@ -7,7 +7,7 @@ Imports Tortenix.DataProxy
 Imports Zendevio.ViewModels
 Imports Tortenix
 Partial Public Class EventPaymentViewModel
-    Inherits ListModifyItemBaseViewModel(Of EventPaymentModel, EventPaymentViewModel, EventPaymentViewModelCollection)
+    Inherits ListModifyItemBaseViewModel
 
 #Region "DesignModeOnlyConstructor"
     'This creates an instance you can bind to from the XAML Designer

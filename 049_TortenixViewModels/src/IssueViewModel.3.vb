@@ -3,7 +3,7 @@ Imports Tortenix.Core.ViewModels
 Imports Tortenix.Models
 
 Partial Public Class IssueViewModel
-    Inherits ListModifyItemBaseViewModel(Of IssueViewModelCollection, IssueViewModel, IssueModel)
+    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' These are the severity choices to offer. Each read returns a new list, so a caller changing

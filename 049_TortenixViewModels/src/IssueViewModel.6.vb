@@ -4,7 +4,7 @@ Imports Tortenix.Core
 Imports Tortenix.Core.ViewModels
 
 Partial Public Class IssueViewModel
-  Inherits ListModifyItemBaseViewModel(Of IssueModel, IssueProxy)
+  Inherits ListModifyItemBaseViewModel
 
   ''' <summary>
   ''' Each step runs only if the previous one succeeded, so the first failing reply is returned

@@ -20,7 +20,7 @@ Public MustInherit Class LKBaseViewModelCollection
 
 #Region " Properties "
 
-    Public Property MenuItem As MenuItem
+    Public Property MenuItem As MenuItem Implements ILKBaseViewModelCollection.MenuItem
 
     Protected Friend m_CurrentLKModel As ILKBaseViewModel
 
@@ -38,9 +38,9 @@ Public MustInherit Class LKBaseViewModelCollection
 
     Private m_ShowAdditionalFilterOff As Boolean
 
-    Public Property CollectionDisplayContainerViewModel As CollectionDisplayContainerViewModel
+    Public Property CollectionDisplayContainerViewModel As CollectionDisplayContainerViewModel Implements ILKBaseViewModelCollection.CollectionDisplayContainerViewModel
 
-    Public Property SelectedAction As Action(Of ILKBaseViewModel)
+    Public Property SelectedAction As Action(Of ILKBaseViewModel) Implements ILKBaseViewModelCollection.SelectedAction
 
     Protected Sub New()
 
@@ -68,7 +68,7 @@ Public MustInherit Class LKBaseViewModelCollection
 
 #Region " Custom Event Handlers "
 
-    Public Overridable Sub RefreshModifiedItem(ID As System.Guid)
+    Public Overridable Sub RefreshModifiedItem(ID As System.Guid) Implements ILKBaseViewModelCollection.RefreshModifiedItem
 
     End Sub
 
@@ -124,7 +124,7 @@ Public MustInherit Class LKBaseViewModelCollection
 
     Public MustOverride Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UserMaster As Boolean = False) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
-    Public Overridable Async Function InitialLoadLookupItemsAsync() As Task(Of ServerReplyContext)
+    Public Overridable Async Function InitialLoadLookupItemsAsync() As Task(Of ServerReplyContext) Implements ILKBaseViewModelCollection.InitialLoadLookupItemsAsync
 
         ' The first load uses an empty predicate and UserMaster False.
         Return Await LoadLookupItemsAsync("", False)
@@ -138,7 +138,7 @@ Public MustInherit Class LKBaseViewModelCollection
     ''' <summary>
     ''' Setting this directly skips the 250 ms typing delay that LKFilterText applies.
     ''' </summary>
-    Public Property LKFilter As String
+    Public Property LKFilter As String Implements ILKBaseViewModelCollection.LKFilter
         Get
             Return m_LKFilter
         End Get
@@ -154,7 +154,7 @@ Public MustInherit Class LKBaseViewModelCollection
     ''' The base class has no list and returns Nothing; derived classes supply the filtered
     ''' items.
     ''' </summary>
-    Public Overridable Function GetFilteredLKList() As IEnumerable(Of LKBaseViewModel)
+    Public Overridable Function GetFilteredLKList() As IEnumerable(Of LKBaseViewModel) Implements ILKBaseViewModelCollection.GetFilteredLKList
         Return Nothing
     End Function
 
@@ -162,7 +162,7 @@ Public MustInherit Class LKBaseViewModelCollection
         Return False
     End Function
 
-    Public Property LKFilterText As String
+    Public Property LKFilterText As String Implements ILKBaseViewModelCollection.LKFilterText
         Get
             Return m_LKFilterText
         End Get
@@ -208,7 +208,7 @@ Public MustInherit Class LKBaseViewModelCollection
         End Set
     End Property
 
-    Public Property ShowHelpPopup As Boolean
+    Public Property ShowHelpPopup As Boolean Implements ILKBaseViewModelCollection.ShowHelpPopup
         Get
             Return m_ShowHelpPopup
         End Get
@@ -219,14 +219,14 @@ Public MustInherit Class LKBaseViewModelCollection
         End Set
     End Property
 
-    Public Overridable Sub FilterChanged()
+    Public Overridable Sub FilterChanged() Implements ILKBaseViewModelCollection.FilterChanged
 
     End Sub
 
     ''' <summary>
     ''' The command is built on first read and the same instance is returned after that.
     ''' </summary>
-    Public ReadOnly Property LookupCommand As Object
+    Public ReadOnly Property LookupCommand As Object Implements ILKBaseViewModelCollection.LookupCommand
         Get
             If m_LookupCommand Is Nothing Then
                 Dim CommandFactory As ICommandFactory = Bootstrapper.Resolve(GetType(ICommandFactory))
@@ -312,7 +312,7 @@ Public MustInherit Class LKBaseViewModelCollection
     ''' <summary>
     ''' Makes bound views re-read the list without changing the filter.
     ''' </summary>
-    Public Sub RefreshLookupList()
+    Public Sub RefreshLookupList() Implements ILKBaseViewModelCollection.RefreshLookupList
         RaisePropertyChanged("vmFilteredLK")
     End Sub
 
@@ -371,6 +371,89 @@ Public MustInherit Class LKBaseViewModelCollection
         End Set
     End Property
     Private m_HelpPopupEnabled As Boolean = False
+
+    Private m_EmbeddedInConsole As Boolean
+    Private m_LookupOpacity As Decimal = 1
+    Private m_AutoSelect As Boolean = True
+    Private m_isLoaded As Boolean
+
+#Region " Members of the current program's lookup lists "
+
+    Public Property EmbeddedInConsole As Boolean Implements ILKBaseViewModelCollection.EmbeddedInConsole
+        Get
+            Return m_EmbeddedInConsole
+        End Get
+        Set(value As Boolean)
+            If ChangePropertyValue(m_EmbeddedInConsole, value) Then RaisePropertyChanged("EmbeddedInConsole")
+        End Set
+    End Property
+
+    Public Property LookupOpacity As Decimal Implements ILKBaseViewModelCollection.LookupOpacity
+        Get
+            Return m_LookupOpacity
+        End Get
+        Set(value As Decimal)
+            If ChangePropertyValue(m_LookupOpacity, value) Then RaisePropertyChanged("LookupOpacity")
+        End Set
+    End Property
+
+    Public Property AutoSelect As Boolean Implements ILKBaseViewModelCollection.AutoSelect
+        Get
+            Return m_AutoSelect
+        End Get
+        Set(value As Boolean)
+            If ChangePropertyValue(m_AutoSelect, value) Then RaisePropertyChanged("AutoSelect")
+        End Set
+    End Property
+
+    ''' <summary>Flag if the control is fully loaded.</summary>
+    Public Property IsLoaded As Boolean Implements ILKBaseViewModelCollection.IsLoaded
+        Get
+            Return m_isLoaded
+        End Get
+        Set(value As Boolean)
+            If ChangePropertyValue(m_isLoaded, value) Then RaisePropertyChanged("isLoaded")
+        End Set
+    End Property
+
+    ''' <summary>Set by the control that populates the lookup list.</summary>
+    Public Property SelectedLKModel As ILKBaseViewModel Implements ILKBaseViewModelCollection.SelectedLKModel
+
+    Public Property SelectedViewModel As IUpdateableBaseViewModel Implements ILKBaseViewModelCollection.SelectedViewModel
+
+    ''' <summary>Lets a repeat selection of the current record go through CurrentLKModel again.</summary>
+    Public Sub ClearLastSelected() Implements ILKBaseViewModelCollection.ClearLastSelected
+        m_CurrentLKModel = Nothing
+    End Sub
+
+    ''' <summary>
+    ''' The lists' SetSelected: -1 picks the first shown, non-archived item of vmFilteredLK, another
+    ''' index that item.
+    ''' </summary>
+    Public Overridable Function SetSelectedAsync(Index As Integer) As Task Implements ILKBaseViewModelCollection.SetSelectedAsync
+        Dim Items = CType(GetValue("vmFilteredLK"), IEnumerable)?.Cast(Of LKBaseViewModel)()
+        If Items IsNot Nothing Then CurrentLKModel = If(Index = -1, Items.FirstOrDefault(Function(x) x.ShowItem And Not x.Archive), Items.ElementAtOrDefault(Index))
+        Return Task.CompletedTask
+    End Function
+
+    Public Function SetCurrentLKViewModelAsync(SelectedLKViewModel As ILKBaseViewModel) As Task Implements ILKBaseViewModelCollection.SetCurrentLKViewModelAsync
+        CurrentLKModel = SelectedLKViewModel
+        Return Task.CompletedTask
+    End Function
+
+    Private Function ILKBaseViewModelCollection_LoadLookupItemsAsync(Optional Predicate As String = "") As Task(Of ServerReplyContext) Implements ILKBaseViewModelCollection.LoadLookupItemsAsync
+        Return LoadLookupItemsAsync(Predicate, False)
+    End Function
+
+    Public Function InitialLoadLookupItemAsync() As Task(Of ServerReplyContext) Implements ILKBaseViewModelCollection.InitialLoadLookupItemAsync
+        Return InitialLoadLookupItemsAsync()
+    End Function
+
+    Public Function LoadLookupItemAsync() As Task(Of ServerReplyContext) Implements ILKBaseViewModelCollection.LoadLookupItemAsync
+        Return LoadLookupItemsAsync("", False)
+    End Function
+
+#End Region
 
     Private Sub HelpTimerElapsed()
         ShowHelpPopup = True

@@ -6,7 +6,7 @@ Imports Tortenix.Core
 Imports Tortenix.Models
 
 Partial Public Class PupilExamViewModel
-    Inherits ListModifyItemBaseViewModel(Of Models.PupilExamModel, PupilExamViewModel)
+    Inherits ListModifyItemBaseViewModel
 
     Public Overrides Async Function GetItem(Optional ByVal IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
         Dim Reply As ServerReplyContext

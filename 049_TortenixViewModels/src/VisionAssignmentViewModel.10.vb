@@ -5,7 +5,7 @@ Imports Tortenix.Core.Toolkit
 Imports Tortenix.Core.ViewModels
 
 Partial Public Class VisionAssignmentViewModel
-  Inherits Tortenix.Core.ViewModels.ListModifyItemBaseViewModel(Of VisionAssignmentModel, VisionAssignmentProxy)
+  Inherits Tortenix.Core.ViewModels.ListModifyItemBaseViewModel
 
 #Region "Properties mapped from lookup objects"
   ''' <summary>
