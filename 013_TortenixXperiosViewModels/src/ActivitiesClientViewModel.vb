@@ -2,7 +2,7 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.DataProxy
 
-Partial Public Class ActivitiesClientViewModel
+Partial Public Class PupilActivityViewModelCollection
     Inherits ListBaseViewModelCollection(Of IPupilActivityViewModel)
     Implements IPupilActivityViewModelCollection, IActivityClientViewModel, IExcelViewModel
 

@@ -12,7 +12,7 @@ Imports VelneNor.SDK
 Imports VelneNor.SDK.Enums
 
 
-Partial Public Class ActivityClientViewModel
+Partial Public Class PupilActivityViewModelCollection
     Inherits ListBaseViewModelCollection(Of IPupilActivityViewModel)
     Implements IPupilActivityViewModelCollection, IActivityClientViewModel, IExcelViewModel
 

@@ -5,7 +5,7 @@ Imports Tortenix.Xperios.Core.ExtenionMethods
 Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Models.Base
 
-Partial Public Class ActivityClientViewModel
+Partial Public Class PupilActivityViewModelCollection
     Inherits ListBaseViewModelCollection(Of IPupilActivityViewModel)
     Implements IPupilActivityViewModelCollection
     Implements IActivityClientViewModel
@@ -13,13 +13,6 @@ Partial Public Class ActivityClientViewModel
 
 #Region "Common"
 
-    ''' <summary>
-    ''' Each lookup below is held locally only when this is not a dependency view model;
-    ''' otherwise the getter asks the parent for its own property of the same name, so the name
-    ''' strings must match the parent's property names exactly. The setter always writes the
-    ''' local field, and that value is not returned while IsDependancyViewModel is True.
-    ''' </summary>
-    Private m_AuditionLK As List(Of LKAuditionViewModel)
     Public Property AuditionLK As List(Of LKAuditionViewModel)
         Get
             If IsDependancyViewModel = False Then
@@ -48,7 +41,6 @@ Partial Public Class ActivityClientViewModel
         End Get
     End Property
 
-    Private m_TeacherLK As List(Of LKTeacherViewModel)
     Public Property TeacherLK As List(Of LKTeacherViewModel)
         Get
             If IsDependancyViewModel = False Then
@@ -71,7 +63,6 @@ Partial Public Class ActivityClientViewModel
         End Get
     End Property
 
-    Private m_EventLK As List(Of LKEventViewModel)
     Public Property EventLK As List(Of LKEventViewModel)
         Get
             If IsDependancyViewModel = False Then
@@ -94,7 +85,6 @@ Partial Public Class ActivityClientViewModel
         End Get
     End Property
 
-    Private m_CentreLK As List(Of LKCentreViewModel)
     Public Property CentreLK As List(Of LKCentreViewModel)
         Get
             If IsDependancyViewModel = False Then
@@ -117,7 +107,6 @@ Partial Public Class ActivityClientViewModel
         End Get
     End Property
 
-    Private m_StudyLK As List(Of LKStudyViewModel)
     Public Property StudyLK As List(Of LKStudyViewModel)
         Get
             If IsDependancyViewModel = False Then
@@ -140,7 +129,6 @@ Partial Public Class ActivityClientViewModel
         End Get
     End Property
 
-    Private m_GenderLK As List(Of LKGenderViewModel)
     Public Property GenderLK As List(Of LKGenderViewModel)
         Get
             If IsDependancyViewModel = False Then
@@ -165,7 +153,6 @@ Partial Public Class ActivityClientViewModel
         End Get
     End Property
 
-    Private m_FilterServiceTypeCategorySet As ServiceTypeModel.ServiceTypeCategorySetEnum
     Public Property FilterServiceTypeCategorySet As ServiceTypeModel.ServiceTypeCategorySetEnum
         Get
             Return m_FilterServiceTypeCategorySet
@@ -178,7 +165,6 @@ Partial Public Class ActivityClientViewModel
         End Set
     End Property
 
-    Dim m_ApplicationSortOrder As ApplicationSortOrderEnum
     Public Property ApplicationSortOrder As ApplicationSortOrderEnum
       Get
         Return m_ApplicationSortOrder
@@ -244,7 +230,6 @@ Partial Public Class ActivityClientViewModel
       End Get
     End Property
 
-    Dim m_AcademicYear_IsChecked As Boolean
     Public Property AcademicYearFilter_IsChecked As Boolean
       Get
         Return m_AcademicYear_IsChecked
@@ -273,7 +258,6 @@ Partial Public Class ActivityClientViewModel
     End Property
 
 
-    Dim m_PupilActivityViewMode As IPupilActivityViewModelCollection.PupilActivityViewModeEnum
     Public Property PupilActivityViewMode As IPupilActivityViewModelCollection.PupilActivityViewModeEnum Implements IPupilActivityViewModelCollection.PupilActivityViewMode
         Get
             Return m_PupilActivityViewMode
@@ -364,7 +348,6 @@ Partial Public Class ActivityClientViewModel
 
 #End Region
 
-    Private m_AllowAddPupil As Boolean
     Public Property AllowAddPupil As Boolean
         Get
             Return m_AllowAddPupil
@@ -376,7 +359,6 @@ Partial Public Class ActivityClientViewModel
         End Set
     End Property
 
-    Private m_AlwaysLoadDebtor As Boolean
     Public Property AlwaysLoadDebtor As Boolean
         Get
             Return m_AlwaysLoadDebtor
@@ -390,7 +372,6 @@ Partial Public Class ActivityClientViewModel
 
     Public Property LoadingPupilActivitytList As Boolean
 
-    Private m_ShowLoadingProgress As Boolean
     Public Property ShowLoadingProgress As Boolean
         Get
             Return m_ShowLoadingProgress
@@ -402,7 +383,6 @@ Partial Public Class ActivityClientViewModel
         End Set
     End Property
 
-    Private m_StudyItemViewModelCollection As StudyItemViewModelCollection
     Public Property StudyItemViewModelCollection As StudyItemViewModelCollection
         Get
             Return m_StudyItemViewModelCollection
@@ -428,7 +408,6 @@ Partial Public Class ActivityClientViewModel
         End Get
     End Property
 
-    Private m_LKStudyViewModelCollection As LKStudyViewModelCollection
     Public Property LKStudyViewModelCollection As LKStudyViewModelCollection
         Get
             Return m_LKStudyViewModelCollection
@@ -440,7 +419,6 @@ Partial Public Class ActivityClientViewModel
         End Set
     End Property
 
-    Private m_LKGroupViewModelCollection As LKGroupViewModelCollection
     Public Property LKGroupViewModelCollection As LKGroupViewModelCollection
         Get
             Return m_LKGroupViewModelCollection
@@ -471,7 +449,6 @@ Partial Public Class ActivityClientViewModel
         End Get
     End Property
 
-    Private m_LKAuditionViewModelCollection As LKAuditionViewModelCollection
     Public Property LKAuditionViewModelCollection As LKAuditionViewModelCollection
         Get
             Return m_LKAuditionViewModelCollection
@@ -666,7 +643,6 @@ Partial Public Class ActivityClientViewModel
 
 #Region "IEditorWindowServices Members"
 
-    Private m_ProvidedSelectedDate As Date
     Public Property ProvidedSelectedDate() As Date
         Get
             Return m_ProvidedSelectedDate

@@ -4,7 +4,7 @@ Imports Tortenix.Xperios.Models
 Imports SkiaSharp
 Imports Tortenix.Xperios.ViewModels.IPupilActivityViewModelCollection
 
-Partial Public Class ActivityCollectionModel
+Partial Public Class PupilActivityViewModelCollection
     Inherits ListBaseViewModelCollection(Of IPupilActivityViewModel)
     Implements IPupilActivityViewModelCollection, IActivityClientViewModel, IExcelViewModel
 

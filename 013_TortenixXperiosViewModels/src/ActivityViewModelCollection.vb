@@ -4,7 +4,7 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 Imports VelneNor.SDK
 
-Partial Public Class ActivityViewModelCollection
+Partial Public Class PupilActivityViewModelCollection
  Inherits ListBaseViewModelCollection(Of IPupilActivityViewModel)
  Implements IPupilActivityViewModelCollection, IActivityClientViewModel, IExcelViewModel
 

@@ -59,6 +59,38 @@ Public Interface IContactLedgerViewModelCollection
     Property CreditReasonLK As List(Of LKCreditReasonViewModel)
     ReadOnly Property AvailableCreditReasonLK As List(Of LKCreditReasonViewModel)
 
+    ReadOnly Property ActivityPlanViewModelCollection As ActivityPlanViewModelCollection
+    Property AllTransactionsForDebtorLoaded As Boolean
+    ReadOnly Property ContactActivityViewModelCollection As ContactActivityViewModelCollection
+    Property CurrentRelatedTransaction As IContactLedgerViewModel
+    Property DebtorInvoicesLoaded As Boolean
+    ReadOnly Property FilteredInvoiceList As IEnumerable(Of IContactLedgerViewModel)
+    ReadOnly Property FilteredLedgerList As List(Of IContactLedgerViewModel)
+    ReadOnly Property InvoiceList As IEnumerable(Of IContactLedgerViewModel)
+    ReadOnly Property LastCardPaymentStatus_Formatted As String
+    ReadOnly Property LastCardPaymentStatus_Label As String
+    ReadOnly Property LastCardPaymentStatus_ToolTip As String
+    ReadOnly Property LastInvoiceDate_Formatted As String
+    ReadOnly Property LastInvoiceDate_Label As String
+    ReadOnly Property LastInvoiceDate_ToolTip As String
+    ReadOnly Property OutstandingAmount As Decimal
+    ReadOnly Property OutstandingAmount_Formatted As String
+    ReadOnly Property PupilActivityViewModelCollection As PupilActivityViewModelCollection
+    ReadOnly Property SelectedAmount As Decimal
+    ReadOnly Property SelectedAmount_Formatted As String
+    ReadOnly Property SelectedAmount_Label As String
+    Property ShowAllInvoices As Boolean
+    ReadOnly Property ShowAllInvoices_Label As String
+    ReadOnly Property ShowAllInvoices_ToolTip As String
+    ReadOnly Property ShowAllInvoices_Visible As Boolean
+    Property ShowUnallocated As Boolean
+    ReadOnly Property ShowUnallocated_Label As String
+    ReadOnly Property ShowUnallocated_Tooltip As String
+    ReadOnly Property UnallocatedAmount As Decimal
+    ReadOnly Property UnallocatedAmount_Formatted As String
+    ReadOnly Property UnallocatedAmount_Label As String
+    ReadOnly Property UnallocatedAmount_Tooltip As String
+
 End Interface
 
 ''' <summary>
@@ -94,5 +126,48 @@ Public Interface IContactLedgerViewModel
 
     'Functions
     Function EnsureLedgerItemLoadedAsync() As Task(Of ServerReplyContext)
+
+    ReadOnly Property Allocated_Colour As TortenixCoreEnums.StandardColoursEnum
+    ReadOnly Property Credit_ColLabel As String
+    ReadOnly Property Debit_ColLabel As String
+    Property Debtor As System.Guid
+    ReadOnly Property Debtor_Label As String
+    ReadOnly Property Debtor_ToolTip As String
+    ReadOnly Property Debtor_Visible As Boolean
+    Property InvoiceTransID As System.Guid
+    Property InvoiceTransID_IsChecked As Boolean
+    ReadOnly Property InvoiceTransID_Label As String
+    ReadOnly Property InvoiceTransID_ToolTip As String
+    ReadOnly Property InvoiceTransID_Visible As Boolean
+    Property Narrative As String
+    ReadOnly Property Narrative_Label As String
+    ReadOnly Property Narrative_ToolTip As String
+    ReadOnly Property Narrative_Visible As Boolean
+    ReadOnly Property Outstanding_Formatted As String
+    Property Status As String
+    ReadOnly Property Status_Formatted As String
+    ReadOnly Property Status_Label As String
+    ReadOnly Property Status_ToolTip As String
+    ReadOnly Property Status_Visible As Boolean
+    Property TransDate As Date
+    ReadOnly Property TransDate_Label As String
+    ReadOnly Property TransDate_ToolTip As String
+    ReadOnly Property TransDate_Visible As Boolean
+    Property TransID As System.Guid
+    ReadOnly Property TransID_Label As String
+    ReadOnly Property TransID_ToolTip As String
+    ReadOnly Property TransID_Visible As Boolean
+    Property TransNo As Integer
+    ReadOnly Property TransNo_Label As String
+    ReadOnly Property TransNo_ToolTip As String
+    ReadOnly Property TransNo_Visible As Boolean
+    Property TransType As Integer
+    ReadOnly Property TransType_Label As String
+    ReadOnly Property TransType_ToolTip As String
+    ReadOnly Property TransType_Visible As Boolean
+    Property TransValue As Decimal
+    ReadOnly Property TransValue_Label As String
+    ReadOnly Property TransValue_ToolTip As String
+    ReadOnly Property TransValue_Visible As Boolean
 
 End Interface

@@ -145,4 +145,40 @@ Public Interface IPupilActivityViewModel
     ''' </summary>
     Function EnsurePupilActivityItemLoadedAsync() As Task(Of ServerReplyContext)
 
+    Property AcademicYearLK As List(Of LKAcademicYearViewModel)
+    Property ActivityRateLK As List(Of LKActivityRateViewModel)
+    ReadOnly Property AvailableAcademicYearLK As List(Of LKAcademicYearViewModel)
+    ReadOnly Property AvailableAcademicYearTermLK As List(Of LKAcademicYearTermViewModel)
+    ReadOnly Property AvailableActivityRateLK As List(Of LKActivityRateViewModel)
+    ReadOnly Property DepositDetails_Label As String
+    ReadOnly Property Details_Header As String
+    ReadOnly Property Diary_Header As String
+    ReadOnly Property Evidence_Header As String
+    ReadOnly Property Experience_Header As String
+    ReadOnly Property FeeDetails_Label As String
+    ReadOnly Property Finance_Header As String
+    ReadOnly Property Information_Header As String
+    ReadOnly Property Journal_Header As String
+    ReadOnly Property StatusIcon As String
+    ReadOnly Property StatusIconColor As TortenixCoreEnums.StandardColoursEnum
+    ReadOnly Property StatusIconToolTip As String
+    Property SubsidyLK As List(Of LKSubsidyViewModel)
+    ReadOnly Property Term1ActivityFinanceViewModel_Expanded As Boolean
+    ReadOnly Property Term1ActivityFinanceViewModel_Label As String
+    ReadOnly Property Term2ActivityFinanceViewModel_Expanded As Boolean
+    ReadOnly Property Term2ActivityFinanceViewModel_Label As String
+    ReadOnly Property Term3ActivityFinanceViewModel_Expanded As Boolean
+    ReadOnly Property Term3ActivityFinanceViewModel_Label As String
+    ReadOnly Property Term3ActivityFinanceViewModel_Visible As Boolean
+    ReadOnly Property Term4ActivityFinanceViewModel_Expanded As Boolean
+    ReadOnly Property Term4ActivityFinanceViewModel_Label As String
+    ReadOnly Property Term4ActivityFinanceViewModel_Visible As Boolean
+    ReadOnly Property Term5ActivityFinanceViewModel_Expanded As Boolean
+    ReadOnly Property Term5ActivityFinanceViewModel_Label As String
+    ReadOnly Property Term5ActivityFinanceViewModel_Visible As Boolean
+    ReadOnly Property Term6ActivityFinanceViewModel_Expanded As Boolean
+    ReadOnly Property Term6ActivityFinanceViewModel_Label As String
+    ReadOnly Property Term6ActivityFinanceViewModel_Visible As Boolean
+    ReadOnly Property Tuition_Header As String
+
 End Interface

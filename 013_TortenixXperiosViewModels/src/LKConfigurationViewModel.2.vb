@@ -35,7 +35,7 @@ Partial Public Class LKConfigurationViewModel
 
 #End Region
 
-    Public ReadOnly Property UseBursary As Boolean
+    Public ReadOnly Property UseBursary As Boolean Implements ILKConfigurationViewModel.UseBursary
         Get
             ' In design mode, or before a configuration model is set, the switch reads as
             ' False so bindings still get a value. OrElse short-circuits, so the model is
@@ -83,7 +83,7 @@ Partial Public Class LKConfigurationViewModel
 
 #End Region
 
-    Public ReadOnly Property UseLAC As Boolean
+    Public ReadOnly Property UseLAC As Boolean Implements ILKConfigurationViewModel.UseLAC
         Get
             If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return False
             Return LKConfigurationModel.UseLAC
@@ -116,7 +116,7 @@ Partial Public Class LKConfigurationViewModel
 
 #End Region
 
-    Public ReadOnly Property UseSEN As Boolean
+    Public ReadOnly Property UseSEN As Boolean Implements ILKConfigurationViewModel.UseSEN
         Get
             If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return False
             Return LKConfigurationModel.UseSEN
@@ -149,7 +149,7 @@ Partial Public Class LKConfigurationViewModel
 
 #End Region
 
-    Public ReadOnly Property UseHasBeenInCare As Boolean
+    Public ReadOnly Property UseHasBeenInCare As Boolean Implements ILKConfigurationViewModel.UseHasBeenInCare
         Get
             If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return False
             Return LKConfigurationModel.UseHasBeenInCare
@@ -182,7 +182,7 @@ Partial Public Class LKConfigurationViewModel
 
 #End Region
 
-    Public ReadOnly Property UseIsCarer As Boolean
+    Public ReadOnly Property UseIsCarer As Boolean Implements ILKConfigurationViewModel.UseIsCarer
         Get
             If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return False
             Return LKConfigurationModel.UseIsCarer
@@ -215,7 +215,7 @@ Partial Public Class LKConfigurationViewModel
 
 #End Region
 
-    Public ReadOnly Property UseNationality As Boolean
+    Public ReadOnly Property UseNationality As Boolean Implements ILKConfigurationViewModel.UseNationality
         Get
             If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return False
             Return LKConfigurationModel.UseNationality
@@ -248,7 +248,7 @@ Partial Public Class LKConfigurationViewModel
 
 #End Region
 
-    Public ReadOnly Property UseCountry As Boolean
+    Public ReadOnly Property UseCountry As Boolean Implements ILKConfigurationViewModel.UseCountry
         Get
             If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return False
             Return LKConfigurationModel.UseCountry
@@ -281,7 +281,7 @@ Partial Public Class LKConfigurationViewModel
 
 #End Region
 
-    Public ReadOnly Property UseGiftAid As Boolean
+    Public ReadOnly Property UseGiftAid As Boolean Implements ILKConfigurationViewModel.UseGiftAid
         Get
             If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return False
             Return LKConfigurationModel.UseGiftAid
@@ -314,7 +314,7 @@ Partial Public Class LKConfigurationViewModel
 
 #End Region
 
-    Public ReadOnly Property UsePronouns As Boolean
+    Public ReadOnly Property UsePronouns As Boolean Implements ILKConfigurationViewModel.UsePronouns
         Get
             If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return False
             Return LKConfigurationModel.UsePronouns
@@ -351,7 +351,7 @@ Partial Public Class LKConfigurationViewModel
     ''' Sender address for outgoing e-mail. In design mode or with no model it returns a
     ''' bracketed placeholder rather than an empty string.
     ''' </summary>
-    Public ReadOnly Property FromEmail As String
+    Public ReadOnly Property FromEmail As String Implements ILKConfigurationViewModel.FromEmail
         Get
             ' Because this placeholder is non-empty, FromEmail_Visible treats the field as
             ' filled in design mode, so the designer shows it.
@@ -393,7 +393,7 @@ Partial Public Class LKConfigurationViewModel
 
 #End Region
 
-    Public ReadOnly Property ReplyEmail As String
+    Public ReadOnly Property ReplyEmail As String Implements ILKConfigurationViewModel.ReplyEmail
         Get
             ' Bracketed placeholder for design mode or no model. It is non-empty, so
             ' ReplyEmail_Visible shows the field in the designer.
@@ -435,7 +435,7 @@ Partial Public Class LKConfigurationViewModel
 
 #End Region
 
-    Public ReadOnly Property UsersDefaultToBusinessEmail As Boolean
+    Public ReadOnly Property UsersDefaultToBusinessEmail As Boolean Implements ILKConfigurationViewModel.UsersDefaultToBusinessEmail
         Get
             If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return False
             Return LKConfigurationModel.UsersDefaultToBusinessEmail
@@ -468,7 +468,7 @@ Partial Public Class LKConfigurationViewModel
 
 #End Region
 
-    Public ReadOnly Property EnquiryTelNo As String
+    Public ReadOnly Property EnquiryTelNo As String Implements ILKConfigurationViewModel.EnquiryTelNo
         Get
             ' Design-mode placeholder. It is non-empty, so the telephone field is visible in
             ' the designer.
@@ -514,7 +514,7 @@ Partial Public Class LKConfigurationViewModel
     ''' Text used as the word for a pupil. Its default label is "Pupil" rather than the key
     ''' spelled out.
     ''' </summary>
-    Public ReadOnly Property PupilDsc As String
+    Public ReadOnly Property PupilDsc As String Implements ILKConfigurationViewModel.PupilDsc
         Get
             If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return "(PupilDsc Value)"
             Return LKConfigurationModel.PupilDsc
@@ -556,7 +556,7 @@ Partial Public Class LKConfigurationViewModel
     ''' Read as a Boolean from the model. Its visibility rule never looks at the value, so under
     ''' Notspecified the field shows whether it is True or False.
     ''' </summary>
-    Public ReadOnly Property StdEmailTemplateImage1URL As Boolean
+    Public ReadOnly Property StdEmailTemplateImage1URL As Boolean Implements ILKConfigurationViewModel.StdEmailTemplateImage1URL
         Get
             If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return False
             Return LKConfigurationModel.StdEmailTemplateImage1URL
@@ -592,7 +592,7 @@ Partial Public Class LKConfigurationViewModel
     ''' <summary>
     ''' Boolean like Image1. Visibility under Notspecified does not depend on its value.
     ''' </summary>
-    Public ReadOnly Property StdEmailTemplateImage2URL As Boolean
+    Public ReadOnly Property StdEmailTemplateImage2URL As Boolean Implements ILKConfigurationViewModel.StdEmailTemplateImage2URL
         Get
             If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return False
             Return LKConfigurationModel.StdEmailTemplateImage2URL
@@ -629,7 +629,7 @@ Partial Public Class LKConfigurationViewModel
     ''' Highlight colour text is passed through from the model unchanged. No check on its format
     ''' is made here.
     ''' </summary>
-    Public ReadOnly Property StdEmailTemplateHighlightColourHex As String
+    Public ReadOnly Property StdEmailTemplateHighlightColourHex As String Implements ILKConfigurationViewModel.StdEmailTemplateHighlightColourHex
         Get
             ' Design-mode placeholder is not a colour value. Anything consuming this in the
             ' designer receives the bracketed text.
@@ -670,7 +670,7 @@ Partial Public Class LKConfigurationViewModel
     ''' Fore colour for the highlight is passed through from the model unchanged, like the
     ''' highlight colour.
     ''' </summary>
-    Public ReadOnly Property StdEmailTemplateHighlightForeColourHex As String
+    Public ReadOnly Property StdEmailTemplateHighlightForeColourHex As String Implements ILKConfigurationViewModel.StdEmailTemplateHighlightForeColourHex
         Get
             If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return "(StdEmailTemplateHighlightForeColourHex Value)"
             Return LKConfigurationModel.StdEmailTemplateHighlightForeColourHex
@@ -710,7 +710,7 @@ Partial Public Class LKConfigurationViewModel
     ''' Ages are held as Byte, so each lies between 0 and 255. Design mode and a missing model
     ''' both give 1, not 0.
     ''' </summary>
-    Public ReadOnly Property AdultAge As Byte
+    Public ReadOnly Property AdultAge As Byte Implements ILKConfigurationViewModel.AdultAge
         Get
             ' The value 1 keeps the designer's number box non-zero. It is not a real age
             ' limit.
@@ -753,7 +753,7 @@ Partial Public Class LKConfigurationViewModel
     ''' Same Byte range and design-mode value of 1 as AdultAge. This class does not compare the
     ''' two ages.
     ''' </summary>
-    Public ReadOnly Property ChildResponsibilityAge As Byte
+    Public ReadOnly Property ChildResponsibilityAge As Byte Implements ILKConfigurationViewModel.ChildResponsibilityAge
         Get
             If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return 1
             Return LKConfigurationModel.ChildResponsibilityAge
@@ -790,7 +790,7 @@ Partial Public Class LKConfigurationViewModel
     ''' Same Byte range and design-mode value of 1 as the other ages. A value of 0 is passed
     ''' through unchanged.
     ''' </summary>
-    Public ReadOnly Property MinimumAgeForContactInfo As Byte
+    Public ReadOnly Property MinimumAgeForContactInfo As Byte Implements ILKConfigurationViewModel.MinimumAgeForContactInfo
         Get
             If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return 1
             Return LKConfigurationModel.MinimumAgeForContactInfo
@@ -827,7 +827,7 @@ Partial Public Class LKConfigurationViewModel
     ''' Monetary limit as a Decimal. The design-mode value of 1 makes WriteOffLimit_Visible True
     ''' and shows as one unit of currency.
     ''' </summary>
-    Public ReadOnly Property WriteOffLimit As Decimal
+    Public ReadOnly Property WriteOffLimit As Decimal Implements ILKConfigurationViewModel.WriteOffLimit
         Get
             If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return 1
             Return LKConfigurationModel.WriteOffLimit
@@ -887,7 +887,7 @@ Partial Public Class LKConfigurationViewModel
     ''' <summary>
     ''' Switch read straight from the model. It is False in design mode or when no model is set.
     ''' </summary>
-    Public ReadOnly Property CreditsRequireAuthorisation As Boolean
+    Public ReadOnly Property CreditsRequireAuthorisation As Boolean Implements ILKConfigurationViewModel.CreditsRequireAuthorisation
         Get
             If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return False
             Return LKConfigurationModel.CreditsRequireAuthorisation
@@ -927,7 +927,7 @@ Partial Public Class LKConfigurationViewModel
     ''' <summary>
     ''' Switch read straight from the model. It is False in design mode or when no model is set.
     ''' </summary>
-    Public ReadOnly Property AutoGenerateRefunds As Boolean
+    Public ReadOnly Property AutoGenerateRefunds As Boolean Implements ILKConfigurationViewModel.AutoGenerateRefunds
         Get
             If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return False
             Return LKConfigurationModel.AutoGenerateRefunds
@@ -963,7 +963,7 @@ Partial Public Class LKConfigurationViewModel
 
 #End Region
 
-    Public ReadOnly Property UseGenre As Boolean
+    Public ReadOnly Property UseGenre As Boolean Implements ILKConfigurationViewModel.UseGenre
         Get
             If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return False
             Return LKConfigurationModel.UseGenre
@@ -996,7 +996,7 @@ Partial Public Class LKConfigurationViewModel
 
 #End Region
 
-    Public ReadOnly Property UsePupilExams As Boolean
+    Public ReadOnly Property UsePupilExams As Boolean Implements ILKConfigurationViewModel.UsePupilExams
         Get
             If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return False
             Return LKConfigurationModel.UsePupilExams
@@ -1029,7 +1029,7 @@ Partial Public Class LKConfigurationViewModel
 
 #End Region
 
-    Public ReadOnly Property UseTeacherContracts As Boolean
+    Public ReadOnly Property UseTeacherContracts As Boolean Implements ILKConfigurationViewModel.UseTeacherContracts
         Get
             If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return False
             Return LKConfigurationModel.UseTeacherContracts
@@ -1066,7 +1066,7 @@ Partial Public Class LKConfigurationViewModel
     ''' Only a value and a label are defined for UseLocalAuthority. There is no _Visible member
     ''' beside them, so a view cannot bind its visibility to a rule for this key.
     ''' </summary>
-    Public ReadOnly Property UseLocalAuthority As Boolean
+    Public ReadOnly Property UseLocalAuthority As Boolean Implements ILKConfigurationViewModel.UseLocalAuthority
         Get
             If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return False
             Return LKConfigurationModel.UseLocalAuthority

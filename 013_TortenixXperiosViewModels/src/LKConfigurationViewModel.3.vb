@@ -41,7 +41,7 @@ Partial Public Class LKConfigurationViewModel
 #End Region
 
 #Region "UseVAT Property"
-    Public ReadOnly Property UseVAT As Boolean
+    Public ReadOnly Property UseVAT As Boolean Implements ILKConfigurationViewModel.UseVAT
         Get
             ' Design mode and a missing model return the same fallback, so
             ' LKConfigurationModel is read only when a model exists. For boolean settings the
@@ -89,7 +89,7 @@ Partial Public Class LKConfigurationViewModel
 #End Region
 
 #Region "UseFSM Property"
-    Public ReadOnly Property UseFSM As Boolean
+    Public ReadOnly Property UseFSM As Boolean Implements ILKConfigurationViewModel.UseFSM
         Get
             If Bootstrapper.IsDesignMode Then Return False
 
@@ -128,7 +128,7 @@ Partial Public Class LKConfigurationViewModel
 #End Region
 
 #Region "UsePupilPremium Property"
-    Public ReadOnly Property UsePupilPremium As Boolean
+    Public ReadOnly Property UsePupilPremium As Boolean Implements ILKConfigurationViewModel.UsePupilPremium
         Get
             If Bootstrapper.IsDesignMode Then Return False
 
@@ -167,7 +167,7 @@ Partial Public Class LKConfigurationViewModel
 #End Region
 
 #Region "SiblingDiscountType Property"
-    Public ReadOnly Property SiblingDiscountType As String
+    Public ReadOnly Property SiblingDiscountType As String Implements ILKConfigurationViewModel.SiblingDiscountType
         Get
             ' Unlike the boolean settings, the fallback here is the code "N". It formats as
             ' "None" and keeps SiblingDiscountType_Visible True when there is no override.
@@ -296,7 +296,7 @@ Partial Public Class LKConfigurationViewModel
 #End Region
 
 #Region "SiblingDiscount Property"
-    Public ReadOnly Property SiblingDiscount As Single
+    Public ReadOnly Property SiblingDiscount As Single Implements ILKConfigurationViewModel.SiblingDiscount
         Get
             ' The fallback is 1, not 0, so with no model the discount reads as 1 and
             ' SiblingDiscount_Visible stays True.
@@ -355,7 +355,7 @@ Partial Public Class LKConfigurationViewModel
 #End Region
 
 #Region "ApplySiblingDiscountToFirstSibling Property"
-    Public ReadOnly Property ApplySiblingDiscountToFirstSibling As Boolean
+    Public ReadOnly Property ApplySiblingDiscountToFirstSibling As Boolean Implements ILKConfigurationViewModel.ApplySiblingDiscountToFirstSibling
         Get
             If Bootstrapper.IsDesignMode Then Return False
 
@@ -396,7 +396,7 @@ Partial Public Class LKConfigurationViewModel
 #End Region
 
 #Region "ApplySiblingDiscountAcrossAll Property"
-    Public ReadOnly Property ApplySiblingDiscountAcrossAll As Boolean
+    Public ReadOnly Property ApplySiblingDiscountAcrossAll As Boolean Implements ILKConfigurationViewModel.ApplySiblingDiscountAcrossAll
         Get
             If Bootstrapper.IsDesignMode Then Return False
 
@@ -435,7 +435,7 @@ Partial Public Class LKConfigurationViewModel
 #End Region
 
 #Region "ApplySiblingDiscountAcrossGroupsAndTuition Property"
-    Public ReadOnly Property ApplySiblingDiscountAcrossGroupsAndTuition As Boolean
+    Public ReadOnly Property ApplySiblingDiscountAcrossGroupsAndTuition As Boolean Implements ILKConfigurationViewModel.ApplySiblingDiscountAcrossGroupsAndTuition
         Get
             If Bootstrapper.IsDesignMode Then Return False
 
@@ -474,7 +474,7 @@ Partial Public Class LKConfigurationViewModel
 #End Region
 
 #Region "ApplySiblingDiscountAcrossGroups Property"
-    Public ReadOnly Property ApplySiblingDiscountAcrossGroups As Boolean
+    Public ReadOnly Property ApplySiblingDiscountAcrossGroups As Boolean Implements ILKConfigurationViewModel.ApplySiblingDiscountAcrossGroups
         Get
             If Bootstrapper.IsDesignMode Then Return False
 
@@ -513,7 +513,7 @@ Partial Public Class LKConfigurationViewModel
 #End Region
 
 #Region "ApplySiblingDiscountAcrossTuition Property"
-    Public ReadOnly Property ApplySiblingDiscountAcrossTuition As Boolean
+    Public ReadOnly Property ApplySiblingDiscountAcrossTuition As Boolean Implements ILKConfigurationViewModel.ApplySiblingDiscountAcrossTuition
         Get
             If Bootstrapper.IsDesignMode Then Return False
 
@@ -552,7 +552,7 @@ Partial Public Class LKConfigurationViewModel
 #End Region
 
 #Region "ApplySiblingDiscountsAcrossResources Property"
-    Public ReadOnly Property ApplySiblingDiscountsAcrossResources As Boolean
+    Public ReadOnly Property ApplySiblingDiscountsAcrossResources As Boolean Implements ILKConfigurationViewModel.ApplySiblingDiscountsAcrossResources
         Get
             If Bootstrapper.IsDesignMode Then Return False
 
@@ -594,7 +594,7 @@ Partial Public Class LKConfigurationViewModel
 #End Region
 
 #Region "CalculationOrder Property"
-    Public ReadOnly Property CalculationOrder As Integer
+    Public ReadOnly Property CalculationOrder As Integer Implements ILKConfigurationViewModel.CalculationOrder
         Get
             ' The design-mode and missing-model fallback is 1, which is non-zero, so
             ' CalculationOrder_Visible stays True without a model. Whether 1 equals a
@@ -712,7 +712,7 @@ Partial Public Class LKConfigurationViewModel
 #End Region
 
 #Region "EducationSystem Property"
-    Public ReadOnly Property EducationSystem As Integer
+    Public ReadOnly Property EducationSystem As Integer Implements ILKConfigurationViewModel.EducationSystem
         Get
             ' The same non-zero fallback of 1 as CalculationOrder, which keeps
             ' EducationSystem_Visible True without a model.
@@ -865,7 +865,7 @@ Partial Public Class LKConfigurationViewModel
 #End Region
 
 #Region "UseMedicalNotes Property"
-    Public ReadOnly Property UseMedicalNotes As Boolean
+    Public ReadOnly Property UseMedicalNotes As Boolean Implements ILKConfigurationViewModel.UseMedicalNotes
         Get
             If Bootstrapper.IsDesignMode Then Return False
 
@@ -904,7 +904,7 @@ Partial Public Class LKConfigurationViewModel
 #End Region
 
 #Region "UseSpecialAccess Property"
-    Public ReadOnly Property UseSpecialAccess As Boolean
+    Public ReadOnly Property UseSpecialAccess As Boolean Implements ILKConfigurationViewModel.UseSpecialAccess
         Get
             If Bootstrapper.IsDesignMode Then Return False
 
@@ -943,7 +943,7 @@ Partial Public Class LKConfigurationViewModel
 #End Region
 
 #Region "UseShareInfo Property"
-    Public ReadOnly Property UseShareInfo As Boolean
+    Public ReadOnly Property UseShareInfo As Boolean Implements ILKConfigurationViewModel.UseShareInfo
         Get
             If Bootstrapper.IsDesignMode Then Return False
 
@@ -982,7 +982,7 @@ Partial Public Class LKConfigurationViewModel
 #End Region
 
 #Region "UseInterest Property"
-    Public ReadOnly Property UseInterest As Boolean
+    Public ReadOnly Property UseInterest As Boolean Implements ILKConfigurationViewModel.UseInterest
         Get
             If Bootstrapper.IsDesignMode Then Return False
 
@@ -1021,7 +1021,7 @@ Partial Public Class LKConfigurationViewModel
 #End Region
 
 #Region "EducationMode Property"
-    Public ReadOnly Property EducationMode As Integer
+    Public ReadOnly Property EducationMode As Integer Implements ILKConfigurationViewModel.EducationMode
         Get
             ' The same non-zero fallback of 1, which keeps EducationMode_Visible True without
             ' a model.
@@ -1136,7 +1136,7 @@ Partial Public Class LKConfigurationViewModel
 #End Region
 
 #Region "StartAcademicYearMonth Property"
-    Public ReadOnly Property StartAcademicYearMonth As Integer
+    Public ReadOnly Property StartAcademicYearMonth As Integer Implements ILKConfigurationViewModel.StartAcademicYearMonth
         Get
             ' The model value is returned with no range check, and this setting has no
             ' _Formatted or _Visible member, so callers receive the raw integer.

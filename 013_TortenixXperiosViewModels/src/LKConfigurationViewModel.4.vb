@@ -32,7 +32,7 @@ Partial Public Class LKConfigurationViewModel
 		End Get
 	End Property
 
-	Public ReadOnly Property StartSchoolYearMonth As Integer
+	Public ReadOnly Property StartSchoolYearMonth As Integer Implements ILKConfigurationViewModel.StartSchoolYearMonth
 		Get
 			' Design mode or a missing model gives 1 rather than 0. The _Visible check treats 0 as
 			' empty, so the field stays shown in a designer.
@@ -70,7 +70,7 @@ Partial Public Class LKConfigurationViewModel
 		End Get
 	End Property
 
-	Public ReadOnly Property StartSchoolAge As Integer
+	Public ReadOnly Property StartSchoolAge As Integer Implements ILKConfigurationViewModel.StartSchoolAge
 		Get
 			If IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return 1
 			Return LKConfigurationModel.StartSchoolAge
@@ -102,7 +102,7 @@ Partial Public Class LKConfigurationViewModel
 		End Get
 	End Property
 
-	Public ReadOnly Property EndSchoolAge As Integer
+	Public ReadOnly Property EndSchoolAge As Integer Implements ILKConfigurationViewModel.EndSchoolAge
 		Get
 			If IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return 1
 			Return LKConfigurationModel.EndSchoolAge
@@ -134,7 +134,7 @@ Partial Public Class LKConfigurationViewModel
 		End Get
 	End Property
 
-	Public ReadOnly Property SchoolYear1Age As Integer
+	Public ReadOnly Property SchoolYear1Age As Integer Implements ILKConfigurationViewModel.SchoolYear1Age
 		Get
 			If IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return 1
 			Return LKConfigurationModel.SchoolYear1Age
@@ -166,7 +166,7 @@ Partial Public Class LKConfigurationViewModel
 		End Get
 	End Property
 
-	Public ReadOnly Property AllowTeachersToSeeFinances As Boolean
+	Public ReadOnly Property AllowTeachersToSeeFinances As Boolean Implements ILKConfigurationViewModel.AllowTeachersToSeeFinances
 		Get
 			' Flags default to False when there is no model. Their _Visible rule does not look at
 			' the value, so the field still shows.
@@ -201,7 +201,7 @@ Partial Public Class LKConfigurationViewModel
 		End Get
 	End Property
 
-	Public ReadOnly Property AllowTeachersToSeeContactInfo As Boolean
+	Public ReadOnly Property AllowTeachersToSeeContactInfo As Boolean Implements ILKConfigurationViewModel.AllowTeachersToSeeContactInfo
 		Get
 			If IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return False
 			Return LKConfigurationModel.AllowTeachersToSeeContactInfo
@@ -232,7 +232,7 @@ Partial Public Class LKConfigurationViewModel
 		End Get
 	End Property
 
-	Public ReadOnly Property AllowTeachersToManagePupils As Boolean
+	Public ReadOnly Property AllowTeachersToManagePupils As Boolean Implements ILKConfigurationViewModel.AllowTeachersToManagePupils
 		Get
 			If IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return False
 			Return LKConfigurationModel.AllowTeachersToManagePupils
@@ -263,7 +263,7 @@ Partial Public Class LKConfigurationViewModel
 		End Get
 	End Property
 
-	Public ReadOnly Property AllowTeachersToAlterScheduleTimes As Boolean
+	Public ReadOnly Property AllowTeachersToAlterScheduleTimes As Boolean Implements ILKConfigurationViewModel.AllowTeachersToAlterScheduleTimes
 		Get
 			If IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return False
 			Return LKConfigurationModel.AllowTeachersToAlterScheduleTimes
@@ -294,7 +294,7 @@ Partial Public Class LKConfigurationViewModel
 		End Get
 	End Property
 
-	Public ReadOnly Property AllowTeachersToAlterScheduleDurations As Boolean
+	Public ReadOnly Property AllowTeachersToAlterScheduleDurations As Boolean Implements ILKConfigurationViewModel.AllowTeachersToAlterScheduleDurations
 		Get
 			If IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return False
 			Return LKConfigurationModel.AllowTeachersToAlterScheduleDurations
@@ -325,7 +325,7 @@ Partial Public Class LKConfigurationViewModel
 		End Get
 	End Property
 
-	Public ReadOnly Property AllowTeachersToCreateActivities As Boolean
+	Public ReadOnly Property AllowTeachersToCreateActivities As Boolean Implements ILKConfigurationViewModel.AllowTeachersToCreateActivities
 		Get
 			If IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return False
 			Return LKConfigurationModel.AllowTeachersToCreateActivities
@@ -356,7 +356,7 @@ Partial Public Class LKConfigurationViewModel
 		End Get
 	End Property
 
-	Public ReadOnly Property AllowTeachersToCancelApplications As Boolean
+	Public ReadOnly Property AllowTeachersToCancelApplications As Boolean Implements ILKConfigurationViewModel.AllowTeachersToCancelApplications
 		Get
 			If IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return False
 			Return LKConfigurationModel.AllowTeachersToCancelApplications
@@ -387,7 +387,7 @@ Partial Public Class LKConfigurationViewModel
 		End Get
 	End Property
 
-	Public ReadOnly Property AllowTeachersToSendEmails As Boolean
+	Public ReadOnly Property AllowTeachersToSendEmails As Boolean Implements ILKConfigurationViewModel.AllowTeachersToSendEmails
 		Get
 			If IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return False
 			Return LKConfigurationModel.AllowTeachersToSendEmails
@@ -418,7 +418,7 @@ Partial Public Class LKConfigurationViewModel
 		End Get
 	End Property
 
-	Public ReadOnly Property AllowNotCurrentlyAtSchool As Boolean
+	Public ReadOnly Property AllowNotCurrentlyAtSchool As Boolean Implements ILKConfigurationViewModel.AllowNotCurrentlyAtSchool
 		Get
 			If IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return False
 			Return LKConfigurationModel.AllowNotCurrentlyAtSchool
@@ -449,7 +449,7 @@ Partial Public Class LKConfigurationViewModel
 		End Get
 	End Property
 
-	Public ReadOnly Property AdditionalAdultContactDsc As String
+	Public ReadOnly Property AdditionalAdultContactDsc As String Implements ILKConfigurationViewModel.AdditionalAdultContactDsc
 		Get
 			' The placeholder is non-empty, so AdditionalAdultContactDsc_Visible shows the field
 			' in design mode.
@@ -484,7 +484,7 @@ Partial Public Class LKConfigurationViewModel
 		End Get
 	End Property
 
-	Public ReadOnly Property FinalInstallmentDue As Integer
+	Public ReadOnly Property FinalInstallmentDue As Integer Implements ILKConfigurationViewModel.FinalInstallmentDue
 		Get
 			' In design mode or with no model the value is 1, which keeps
 			' FinalInstallmentDue_Visible showing the field.
@@ -521,7 +521,7 @@ Partial Public Class LKConfigurationViewModel
 	''' <summary>
 	''' Payment per Term or Monthly,Payment per Month,None,Payment per Term
 	''' </summary>
-	Public ReadOnly Property InstallmentOption As String
+	Public ReadOnly Property InstallmentOption As String Implements ILKConfigurationViewModel.InstallmentOption
 		Get
 			' In design mode the code is "B", which InstallmentOption_Formatted shows as "Payment
 			' per Term or Monthly".
@@ -643,7 +643,7 @@ Partial Public Class LKConfigurationViewModel
 	''' Modules is a bit set. Each module owns one bit from &amp;H1 up to &amp;H1000, and any mix of
 	''' bits may be set at once.
 	''' </summary>
-	Public ReadOnly Property Modules As Integer
+	Public ReadOnly Property Modules As Integer Implements ILKConfigurationViewModel.Modules
 		Get
 			' The design-mode value 1 sets only bit &H1, so Modules_Formatted shows "Tuition" and
 			' Modules_Visible is True.

@@ -70,7 +70,7 @@ Partial Public Class LKConfigurationViewModel
 			End Select
 		End Get
 	End Property
-	Public ReadOnly Property ManualDebtorAccountNo As Boolean
+	Public ReadOnly Property ManualDebtorAccountNo As Boolean Implements ILKConfigurationViewModel.ManualDebtorAccountNo
 		Get
 			' Design mode and a Nothing model both give False, so the model is only read when
 			' it exists.
@@ -106,7 +106,7 @@ Partial Public Class LKConfigurationViewModel
 			End Select
 		End Get
 	End Property
-	Public ReadOnly Property DLInvoiceNoPrefix As String
+	Public ReadOnly Property DLInvoiceNoPrefix As String Implements ILKConfigurationViewModel.DLInvoiceNoPrefix
 		Get
 			' The placeholder is non-empty, so DLInvoiceNoPrefix_Visible shows the row in
 			' design mode even without an override.
@@ -146,7 +146,7 @@ Partial Public Class LKConfigurationViewModel
 			End Select
 		End Get
 	End Property
-	Public ReadOnly Property SwitchBackToHomeDelay As Integer
+	Public ReadOnly Property SwitchBackToHomeDelay As Integer Implements ILKConfigurationViewModel.SwitchBackToHomeDelay
 		Get
 			If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then
 				' The design value is 1 rather than 0, so the design-time row passes the
@@ -186,7 +186,7 @@ Partial Public Class LKConfigurationViewModel
 			End Select
 		End Get
 	End Property
-	Public ReadOnly Property SwitchToNextYearMonthNo As Integer
+	Public ReadOnly Property SwitchToNextYearMonthNo As Integer Implements ILKConfigurationViewModel.SwitchToNextYearMonthNo
 		Get
 			If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then
 				' The design value is 1 so the zero test in SwitchToNextYearMonthNo_Visible
@@ -225,7 +225,7 @@ Partial Public Class LKConfigurationViewModel
 			End Select
 		End Get
 	End Property
-	Public ReadOnly Property GiftAidAgreeText As String
+	Public ReadOnly Property GiftAidAgreeText As String Implements ILKConfigurationViewModel.GiftAidAgreeText
 		Get
 			If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then
 				' The non-empty placeholder keeps the row visible in design mode under the
@@ -265,7 +265,7 @@ Partial Public Class LKConfigurationViewModel
 			End Select
 		End Get
 	End Property
-	Public ReadOnly Property GiftAidDisagreeText As String
+	Public ReadOnly Property GiftAidDisagreeText As String Implements ILKConfigurationViewModel.GiftAidDisagreeText
 		Get
 			If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then
 				Return "(GiftAidDisagreeText Value)"
@@ -302,7 +302,7 @@ Partial Public Class LKConfigurationViewModel
 			End Select
 		End Get
 	End Property
-	Public ReadOnly Property DDFirstMonth As Byte
+	Public ReadOnly Property DDFirstMonth As Byte Implements ILKConfigurationViewModel.DDFirstMonth
 		Get
 			If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then
 				' The Byte settings hold only 0 to 255. Unlike the Integer settings above,
@@ -336,7 +336,7 @@ Partial Public Class LKConfigurationViewModel
 			End Select
 		End Get
 	End Property
-	Public ReadOnly Property DDDayOfMonth As Byte
+	Public ReadOnly Property DDDayOfMonth As Byte Implements ILKConfigurationViewModel.DDDayOfMonth
 		Get
 			If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then
 				Return 1
@@ -368,7 +368,7 @@ Partial Public Class LKConfigurationViewModel
 			End Select
 		End Get
 	End Property
-	Public ReadOnly Property TermlyAdvancePaymentDays As Byte
+	Public ReadOnly Property TermlyAdvancePaymentDays As Byte Implements ILKConfigurationViewModel.TermlyAdvancePaymentDays
 		Get
 			If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then
 				Return 1
@@ -400,7 +400,7 @@ Partial Public Class LKConfigurationViewModel
 			End Select
 		End Get
 	End Property
-	Public ReadOnly Property MonthlyAdvancePaymentDays As Byte
+	Public ReadOnly Property MonthlyAdvancePaymentDays As Byte Implements ILKConfigurationViewModel.MonthlyAdvancePaymentDays
 		Get
 			If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then
 				Return 1
@@ -432,7 +432,7 @@ Partial Public Class LKConfigurationViewModel
 			End Select
 		End Get
 	End Property
-	Public ReadOnly Property MaxNumberOfMonthlyInstallments As Byte
+	Public ReadOnly Property MaxNumberOfMonthlyInstallments As Byte Implements ILKConfigurationViewModel.MaxNumberOfMonthlyInstallments
 		Get
 			If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then
 				Return 1
@@ -464,7 +464,7 @@ Partial Public Class LKConfigurationViewModel
 			End Select
 		End Get
 	End Property
-	Public ReadOnly Property CurrentPayclaimPeriodEnds As Date?
+	Public ReadOnly Property CurrentPayclaimPeriodEnds As Date? Implements ILKConfigurationViewModel.CurrentPayclaimPeriodEnds
 		Get
 			If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then
 				' The string placeholder is converted implicitly to Date, so the design-time
@@ -527,7 +527,7 @@ Partial Public Class LKConfigurationViewModel
 			End Select
 		End Get
 	End Property
-	Public ReadOnly Property CalculateTeacherTravel As Byte
+	Public ReadOnly Property CalculateTeacherTravel As Byte Implements ILKConfigurationViewModel.CalculateTeacherTravel
 		Get
 			If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then
 				Return 0
@@ -626,7 +626,7 @@ Partial Public Class LKConfigurationViewModel
 			End Select
 		End Get
 	End Property
-	Public ReadOnly Property PayClaimIncludeMonths As Byte
+	Public ReadOnly Property PayClaimIncludeMonths As Byte Implements ILKConfigurationViewModel.PayClaimIncludeMonths
 		Get
 			If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then
 				Return 1
@@ -658,7 +658,7 @@ Partial Public Class LKConfigurationViewModel
 			End Select
 		End Get
 	End Property
-	Public ReadOnly Property InvoiceFooter As String
+	Public ReadOnly Property InvoiceFooter As String Implements ILKConfigurationViewModel.InvoiceFooter
 		Get
 			If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then
 				' The non-empty placeholder keeps the footer row visible in design mode.
@@ -696,7 +696,7 @@ Partial Public Class LKConfigurationViewModel
 			End Select
 		End Get
 	End Property
-	Public ReadOnly Property PaymentInfo As String
+	Public ReadOnly Property PaymentInfo As String Implements ILKConfigurationViewModel.PaymentInfo
 		Get
 			If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then
 				' The non-empty placeholder keeps the payment row visible in design mode.
@@ -734,7 +734,7 @@ Partial Public Class LKConfigurationViewModel
 			End Select
 		End Get
 	End Property
-	Public ReadOnly Property SendPaymentScheduleChangedEmail As Boolean
+	Public ReadOnly Property SendPaymentScheduleChangedEmail As Boolean Implements ILKConfigurationViewModel.SendPaymentScheduleChangedEmail
 		Get
 			If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then
 				' The e-mail flags fall back to False. Their visibility does not depend on the
@@ -768,7 +768,7 @@ Partial Public Class LKConfigurationViewModel
 			End Select
 		End Get
 	End Property
-	Public ReadOnly Property SendPaymentScheduleStatusEmail As Boolean
+	Public ReadOnly Property SendPaymentScheduleStatusEmail As Boolean Implements ILKConfigurationViewModel.SendPaymentScheduleStatusEmail
 		Get
 			If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then
 				Return False
@@ -800,7 +800,7 @@ Partial Public Class LKConfigurationViewModel
 			End Select
 		End Get
 	End Property
-	Public ReadOnly Property SendFeesAppliedEmailToIndividuals As Boolean
+	Public ReadOnly Property SendFeesAppliedEmailToIndividuals As Boolean Implements ILKConfigurationViewModel.SendFeesAppliedEmailToIndividuals
 		Get
 			If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then
 				Return False
@@ -832,7 +832,7 @@ Partial Public Class LKConfigurationViewModel
 			End Select
 		End Get
 	End Property
-	Public ReadOnly Property SendFeesAppliedEmailToOrganisation As Boolean
+	Public ReadOnly Property SendFeesAppliedEmailToOrganisation As Boolean Implements ILKConfigurationViewModel.SendFeesAppliedEmailToOrganisation
 		Get
 			If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then
 				Return False
@@ -864,7 +864,7 @@ Partial Public Class LKConfigurationViewModel
 			End Select
 		End Get
 	End Property
-	Public ReadOnly Property LastDDSubmission As Date?
+	Public ReadOnly Property LastDDSubmission As Date? Implements ILKConfigurationViewModel.LastDDSubmission
 		Get
 			If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then
 				' As with the pay-claim date, the string placeholder becomes a non-null Date
@@ -921,7 +921,7 @@ Partial Public Class LKConfigurationViewModel
 			End Select
 		End Get
 	End Property
-	Public ReadOnly Property DebtorReminderPeriod As Integer
+	Public ReadOnly Property DebtorReminderPeriod As Integer Implements ILKConfigurationViewModel.DebtorReminderPeriod
 		Get
 			If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then
 				Return 1

@@ -15,7 +15,7 @@ Partial Public Class LKConfigurationViewModel
     ''' customisations are looked up by. Renaming a property must keep the literal, or existing
     ''' customisations stop matching.
     ''' </summary>
-    Public ReadOnly Property DebtorReminderPeriod_Visible As Boolean Implements ILKConfigurationViewModel.DebtorReminderPeriod_Visible
+    Public ReadOnly Property DebtorReminderPeriod_Visible As Boolean
         Get
             ' An explicit Hide or Show from the user always wins. Only Notspecified falls back to
             ' the setting's own value, and any other enum value hides the field.
@@ -51,7 +51,7 @@ Partial Public Class LKConfigurationViewModel
             End If
         End Get
     End Property
-    Public ReadOnly Property DebtorOrganisationReminderPeriod_Label As String Implements ILKConfigurationViewModel.DebtorOrganisationReminderPeriod_Label
+    Public ReadOnly Property DebtorOrganisationReminderPeriod_Label As String
         Get
             Dim result = ""
             ' When UserGetLabelDsc returns True, result is returned exactly as that call left it.
@@ -63,7 +63,7 @@ Partial Public Class LKConfigurationViewModel
             Return result
         End Get
     End Property
-    Public ReadOnly Property DebtorOrganisationReminderPeriod_Visible As Boolean Implements ILKConfigurationViewModel.DebtorOrganisationReminderPeriod_Visible
+    Public ReadOnly Property DebtorOrganisationReminderPeriod_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("DebtorOrganisationReminderPeriod")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
@@ -93,7 +93,7 @@ Partial Public Class LKConfigurationViewModel
             End If
         End Get
     End Property
-    Public ReadOnly Property BillSchoolsByFinancialYear_Label As String Implements ILKConfigurationViewModel.BillSchoolsByFinancialYear_Label
+    Public ReadOnly Property BillSchoolsByFinancialYear_Label As String
         Get
             Dim result = ""
             If Not UserGetLabelDsc("BillSchoolsByFinancialYear", result) Then
@@ -102,7 +102,7 @@ Partial Public Class LKConfigurationViewModel
             Return result
         End Get
     End Property
-    Public ReadOnly Property BillSchoolsByFinancialYear_Visible As Boolean Implements ILKConfigurationViewModel.BillSchoolsByFinancialYear_Visible
+    Public ReadOnly Property BillSchoolsByFinancialYear_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("BillSchoolsByFinancialYear")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
@@ -129,7 +129,7 @@ Partial Public Class LKConfigurationViewModel
             End If
         End Get
     End Property
-    Public ReadOnly Property FinancialYearStartMonth_Label As String Implements ILKConfigurationViewModel.FinancialYearStartMonth_Label
+    Public ReadOnly Property FinancialYearStartMonth_Label As String
         Get
             Dim result = ""
             If Not UserGetLabelDsc("FinancialYearStartMonth", result) Then
@@ -138,7 +138,7 @@ Partial Public Class LKConfigurationViewModel
             Return result
         End Get
     End Property
-    Public ReadOnly Property FinancialYearStartMonth_Visible As Boolean Implements ILKConfigurationViewModel.FinancialYearStartMonth_Visible
+    Public ReadOnly Property FinancialYearStartMonth_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("FinancialYearStartMonth")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
@@ -168,7 +168,7 @@ Partial Public Class LKConfigurationViewModel
             End If
         End Get
     End Property
-    Public ReadOnly Property PublishCalendarContactCategory_Label As String Implements ILKConfigurationViewModel.PublishCalendarContactCategory_Label
+    Public ReadOnly Property PublishCalendarContactCategory_Label As String
         Get
             Dim result = ""
             If Not UserGetLabelDsc("PublishCalendarContactCategory", result) Then
@@ -177,7 +177,7 @@ Partial Public Class LKConfigurationViewModel
             Return result
         End Get
     End Property
-    Public ReadOnly Property PublishCalendarContactCategory_Visible As Boolean Implements ILKConfigurationViewModel.PublishCalendarContactCategory_Visible
+    Public ReadOnly Property PublishCalendarContactCategory_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("PublishCalendarContactCategory")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
@@ -205,7 +205,7 @@ Partial Public Class LKConfigurationViewModel
             End If
         End Get
     End Property
-    Public ReadOnly Property AllowTwoTierEvents_Label As String Implements ILKConfigurationViewModel.AllowTwoTierEvents_Label
+    Public ReadOnly Property AllowTwoTierEvents_Label As String
         Get
             Dim result = ""
             If Not UserGetLabelDsc("AllowTwoTierEvents", result) Then
@@ -214,7 +214,7 @@ Partial Public Class LKConfigurationViewModel
             Return result
         End Get
     End Property
-    Public ReadOnly Property AllowTwoTierEvents_Visible As Boolean Implements ILKConfigurationViewModel.AllowTwoTierEvents_Visible
+    Public ReadOnly Property AllowTwoTierEvents_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("AllowTwoTierEvents")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
@@ -238,7 +238,7 @@ Partial Public Class LKConfigurationViewModel
             End If
         End Get
     End Property
-    Public ReadOnly Property AllowSchoolConnections_Label As String Implements ILKConfigurationViewModel.AllowSchoolConnections_Label
+    Public ReadOnly Property AllowSchoolConnections_Label As String
         Get
             Dim result = ""
             If Not UserGetLabelDsc("AllowSchoolConnections", result) Then
@@ -247,7 +247,7 @@ Partial Public Class LKConfigurationViewModel
             Return result
         End Get
     End Property
-    Public ReadOnly Property AllowSchoolConnections_Visible As Boolean Implements ILKConfigurationViewModel.AllowSchoolConnections_Visible
+    Public ReadOnly Property AllowSchoolConnections_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("AllowSchoolConnections")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
@@ -271,7 +271,7 @@ Partial Public Class LKConfigurationViewModel
             End If
         End Get
     End Property
-    Public ReadOnly Property ManagePayClaims_Label As String Implements ILKConfigurationViewModel.ManagePayClaims_Label
+    Public ReadOnly Property ManagePayClaims_Label As String
         Get
             Dim result = ""
             If Not UserGetLabelDsc("ManagePayClaims", result) Then
@@ -280,7 +280,7 @@ Partial Public Class LKConfigurationViewModel
             Return result
         End Get
     End Property
-    Public ReadOnly Property ManagePayClaims_Visible As Boolean Implements ILKConfigurationViewModel.ManagePayClaims_Visible
+    Public ReadOnly Property ManagePayClaims_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("ManagePayClaims")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
@@ -307,7 +307,7 @@ Partial Public Class LKConfigurationViewModel
             End If
         End Get
     End Property
-    Public ReadOnly Property DBSInfoText_Label As String Implements ILKConfigurationViewModel.DBSInfoText_Label
+    Public ReadOnly Property DBSInfoText_Label As String
         Get
             Dim result = ""
             If Not UserGetLabelDsc("DBSInfoText", result) Then
@@ -318,7 +318,7 @@ Partial Public Class LKConfigurationViewModel
             Return result
         End Get
     End Property
-    Public ReadOnly Property DBSInfoText_Visible As Boolean Implements ILKConfigurationViewModel.DBSInfoText_Visible
+    Public ReadOnly Property DBSInfoText_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("DBSInfoText")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
@@ -347,7 +347,7 @@ Partial Public Class LKConfigurationViewModel
             End If
         End Get
     End Property
-    Public ReadOnly Property ExemptVATCode_Label As String Implements ILKConfigurationViewModel.ExemptVATCode_Label
+    Public ReadOnly Property ExemptVATCode_Label As String
         Get
             Dim result = ""
             If Not UserGetLabelDsc("ExemptVATCode", result) Then
@@ -356,7 +356,7 @@ Partial Public Class LKConfigurationViewModel
             Return result
         End Get
     End Property
-    Public ReadOnly Property ExemptVATCode_Visible As Boolean Implements ILKConfigurationViewModel.ExemptVATCode_Visible
+    Public ReadOnly Property ExemptVATCode_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("ExemptVATCode")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
@@ -381,7 +381,7 @@ Partial Public Class LKConfigurationViewModel
             End If
         End Get
     End Property
-    Public ReadOnly Property StandardInvoiceHeading_Label As String Implements ILKConfigurationViewModel.StandardInvoiceHeading_Label
+    Public ReadOnly Property StandardInvoiceHeading_Label As String
         Get
             Dim result = ""
             If Not UserGetLabelDsc("StandardInvoiceHeading", result) Then
@@ -390,7 +390,7 @@ Partial Public Class LKConfigurationViewModel
             Return result
         End Get
     End Property
-    Public ReadOnly Property StandardInvoiceHeading_Visible As Boolean Implements ILKConfigurationViewModel.StandardInvoiceHeading_Visible
+    Public ReadOnly Property StandardInvoiceHeading_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("StandardInvoiceHeading")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
@@ -419,7 +419,7 @@ Partial Public Class LKConfigurationViewModel
             End If
         End Get
     End Property
-    Public ReadOnly Property IndividualInvoiceDueDays_Label As String Implements ILKConfigurationViewModel.IndividualInvoiceDueDays_Label
+    Public ReadOnly Property IndividualInvoiceDueDays_Label As String
         Get
             Dim result = ""
             If Not UserGetLabelDsc("IndividualInvoiceDueDays", result) Then
@@ -428,7 +428,7 @@ Partial Public Class LKConfigurationViewModel
             Return result
         End Get
     End Property
-    Public ReadOnly Property IndividualInvoiceDueDays_Visible As Boolean Implements ILKConfigurationViewModel.IndividualInvoiceDueDays_Visible
+    Public ReadOnly Property IndividualInvoiceDueDays_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("IndividualInvoiceDueDays")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
@@ -457,7 +457,7 @@ Partial Public Class LKConfigurationViewModel
             End If
         End Get
     End Property
-    Public ReadOnly Property OrganisationInvoiceDueDays_Label As String Implements ILKConfigurationViewModel.OrganisationInvoiceDueDays_Label
+    Public ReadOnly Property OrganisationInvoiceDueDays_Label As String
         Get
             Dim result = ""
             If Not UserGetLabelDsc("OrganisationInvoiceDueDays", result) Then
@@ -466,7 +466,7 @@ Partial Public Class LKConfigurationViewModel
             Return result
         End Get
     End Property
-    Public ReadOnly Property OrganisationInvoiceDueDays_Visible As Boolean Implements ILKConfigurationViewModel.OrganisationInvoiceDueDays_Visible
+    Public ReadOnly Property OrganisationInvoiceDueDays_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("OrganisationInvoiceDueDays")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
@@ -495,7 +495,7 @@ Partial Public Class LKConfigurationViewModel
             End If
         End Get
     End Property
-    Public ReadOnly Property SchoolsConfirmDiary_Label As String Implements ILKConfigurationViewModel.SchoolsConfirmDiary_Label
+    Public ReadOnly Property SchoolsConfirmDiary_Label As String
         Get
             Dim result = ""
             If Not UserGetLabelDsc("SchoolsConfirmDiary", result) Then
@@ -504,7 +504,7 @@ Partial Public Class LKConfigurationViewModel
             Return result
         End Get
     End Property
-    Public ReadOnly Property SchoolsConfirmDiary_Visible As Boolean Implements ILKConfigurationViewModel.SchoolsConfirmDiary_Visible
+    Public ReadOnly Property SchoolsConfirmDiary_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("SchoolsConfirmDiary")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
@@ -528,7 +528,7 @@ Partial Public Class LKConfigurationViewModel
             End If
         End Get
     End Property
-    Public ReadOnly Property SchoolsConfirmEmailFrequency_Label As String Implements ILKConfigurationViewModel.SchoolsConfirmEmailFrequency_Label
+    Public ReadOnly Property SchoolsConfirmEmailFrequency_Label As String
         Get
             Dim result = ""
             If Not UserGetLabelDsc("SchoolsConfirmEmailFrequency", result) Then
@@ -537,7 +537,7 @@ Partial Public Class LKConfigurationViewModel
             Return result
         End Get
     End Property
-    Public ReadOnly Property SchoolsConfirmEmailFrequency_Visible As Boolean Implements ILKConfigurationViewModel.SchoolsConfirmEmailFrequency_Visible
+    Public ReadOnly Property SchoolsConfirmEmailFrequency_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("SchoolsConfirmEmailFrequency")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
@@ -566,7 +566,7 @@ Partial Public Class LKConfigurationViewModel
             End If
         End Get
     End Property
-    Public ReadOnly Property SLAChangeText_Label As String Implements ILKConfigurationViewModel.SLAChangeText_Label
+    Public ReadOnly Property SLAChangeText_Label As String
         Get
             Dim result = ""
             If Not UserGetLabelDsc("SLAChangeText", result) Then
@@ -575,7 +575,7 @@ Partial Public Class LKConfigurationViewModel
             Return result
         End Get
     End Property
-    Public ReadOnly Property SLAChangeText_Visible As Boolean Implements ILKConfigurationViewModel.SLAChangeText_Visible
+    Public ReadOnly Property SLAChangeText_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("SLAChangeText")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
@@ -603,7 +603,7 @@ Partial Public Class LKConfigurationViewModel
             End If
         End Get
     End Property
-    Public ReadOnly Property InsistOnRegisterKeys_Label As String Implements ILKConfigurationViewModel.InsistOnRegisterKeys_Label
+    Public ReadOnly Property InsistOnRegisterKeys_Label As String
         Get
             Dim result = ""
             If Not UserGetLabelDsc("InsistOnRegisterKeys", result) Then
@@ -612,7 +612,7 @@ Partial Public Class LKConfigurationViewModel
             Return result
         End Get
     End Property
-    Public ReadOnly Property InsistOnRegisterKeys_Visible As Boolean Implements ILKConfigurationViewModel.InsistOnRegisterKeys_Visible
+    Public ReadOnly Property InsistOnRegisterKeys_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("InsistOnRegisterKeys")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
@@ -640,7 +640,7 @@ Partial Public Class LKConfigurationViewModel
             End If
         End Get
     End Property
-    Public ReadOnly Property AssignWaitingListTo_Formatted As String Implements ILKConfigurationViewModel.AssignWaitingListTo_Formatted
+    Public ReadOnly Property AssignWaitingListTo_Formatted As String
         Get
             Dim result = ""
             ' A user-supplied formatted value takes priority. The built-in mapping below runs only
@@ -668,7 +668,7 @@ Partial Public Class LKConfigurationViewModel
             Return result
         End Get
     End Property
-    Public ReadOnly Property AssignWaitingListTo_Label As String Implements ILKConfigurationViewModel.AssignWaitingListTo_Label
+    Public ReadOnly Property AssignWaitingListTo_Label As String
         Get
             Dim result = ""
             If Not UserGetLabelDsc("AssignWaitingListTo", result) Then
@@ -677,7 +677,7 @@ Partial Public Class LKConfigurationViewModel
             Return result
         End Get
     End Property
-    Public ReadOnly Property AssignWaitingListTo_Visible As Boolean Implements ILKConfigurationViewModel.AssignWaitingListTo_Visible
+    Public ReadOnly Property AssignWaitingListTo_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("AssignWaitingListTo")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
@@ -697,7 +697,7 @@ Partial Public Class LKConfigurationViewModel
             End Select
         End Get
     End Property
-    Public ReadOnly Property AssignWaitingListTo_FacultyManager_Visible As Boolean Implements ILKConfigurationViewModel.AssignWaitingListTo_FacultyManager_Visible
+    Public ReadOnly Property AssignWaitingListTo_FacultyManager_Visible As Boolean
         Get
             ' Per-option keys append an option name to the setting name. Under Notspecified every
             ' option is visible, so an option disappears only when explicitly hidden.
@@ -713,7 +713,7 @@ Partial Public Class LKConfigurationViewModel
             End Select
         End Get
     End Property
-    Public ReadOnly Property AssignWaitingListTo_LineManager_Visible As Boolean Implements ILKConfigurationViewModel.AssignWaitingListTo_LineManager_Visible
+    Public ReadOnly Property AssignWaitingListTo_LineManager_Visible As Boolean
         Get
             ' The Line Manager option (code "L") follows the same show-unless-hidden rule.
             Select Case UserCodeCheckVisibility("AssignWaitingListTo_LineManager")
@@ -728,7 +728,7 @@ Partial Public Class LKConfigurationViewModel
             End Select
         End Get
     End Property
-    Public ReadOnly Property AssignWaitingListTo_None_Visible As Boolean Implements ILKConfigurationViewModel.AssignWaitingListTo_None_Visible
+    Public ReadOnly Property AssignWaitingListTo_None_Visible As Boolean
         Get
             ' The None option (code "N") can be hidden independently of the setting itself.
             Select Case UserCodeCheckVisibility("AssignWaitingListTo_None")
@@ -743,7 +743,7 @@ Partial Public Class LKConfigurationViewModel
             End Select
         End Get
     End Property
-    Public ReadOnly Property AssignWaitingListTo_VenueManager_Visible As Boolean Implements ILKConfigurationViewModel.AssignWaitingListTo_VenueManager_Visible
+    Public ReadOnly Property AssignWaitingListTo_VenueManager_Visible As Boolean
         Get
             ' The Venue Manager option (code "V") follows the same show-unless-hidden rule.
             Select Case UserCodeCheckVisibility("AssignWaitingListTo_VenueManager")
@@ -769,7 +769,7 @@ Partial Public Class LKConfigurationViewModel
             End If
         End Get
     End Property
-    Public ReadOnly Property FinanceReplyEmailIndividual_Label As String Implements ILKConfigurationViewModel.FinanceReplyEmailIndividual_Label
+    Public ReadOnly Property FinanceReplyEmailIndividual_Label As String
         Get
             Dim result = ""
             If Not UserGetLabelDsc("FinanceReplyEmailIndividual", result) Then
@@ -778,7 +778,7 @@ Partial Public Class LKConfigurationViewModel
             Return result
         End Get
     End Property
-    Public ReadOnly Property FinanceReplyEmailIndividual_Visible As Boolean Implements ILKConfigurationViewModel.FinanceReplyEmailIndividual_Visible
+    Public ReadOnly Property FinanceReplyEmailIndividual_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("FinanceReplyEmailIndividual")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
@@ -806,7 +806,7 @@ Partial Public Class LKConfigurationViewModel
             End If
         End Get
     End Property
-    Public ReadOnly Property FinanceReplyEmailOrganisation_Label As String Implements ILKConfigurationViewModel.FinanceReplyEmailOrganisation_Label
+    Public ReadOnly Property FinanceReplyEmailOrganisation_Label As String
         Get
             Dim result = ""
             If Not UserGetLabelDsc("FinanceReplyEmailOrganisation", result) Then
@@ -815,7 +815,7 @@ Partial Public Class LKConfigurationViewModel
             Return result
         End Get
     End Property
-    Public ReadOnly Property FinanceReplyEmailOrganisation_Visible As Boolean Implements ILKConfigurationViewModel.FinanceReplyEmailOrganisation_Visible
+    Public ReadOnly Property FinanceReplyEmailOrganisation_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("FinanceReplyEmailOrganisation")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
@@ -849,7 +849,7 @@ Partial Public Class LKConfigurationViewModel
             End If
         End Get
     End Property
-    Public ReadOnly Property AnonymisePupilAfterActiveYears_Label As String Implements ILKConfigurationViewModel.AnonymisePupilAfterActiveYears_Label
+    Public ReadOnly Property AnonymisePupilAfterActiveYears_Label As String
         Get
             Dim result = ""
             If Not UserGetLabelDsc("AnonymisePupilAfterActiveYears", result) Then
@@ -858,7 +858,7 @@ Partial Public Class LKConfigurationViewModel
             Return result
         End Get
     End Property
-    Public ReadOnly Property AnonymisePupilAfterActiveYears_Visible As Boolean Implements ILKConfigurationViewModel.AnonymisePupilAfterActiveYears_Visible
+    Public ReadOnly Property AnonymisePupilAfterActiveYears_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("AnonymisePupilAfterActiveYears")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
@@ -883,7 +883,7 @@ Partial Public Class LKConfigurationViewModel
             End If
         End Get
     End Property
-    Public ReadOnly Property AnonymiseDebtorAfterActiveYears_Label As String Implements ILKConfigurationViewModel.AnonymiseDebtorAfterActiveYears_Label
+    Public ReadOnly Property AnonymiseDebtorAfterActiveYears_Label As String
         Get
             Dim result = ""
             If Not UserGetLabelDsc("AnonymiseDebtorAfterActiveYears", result) Then
@@ -892,7 +892,7 @@ Partial Public Class LKConfigurationViewModel
             Return result
         End Get
     End Property
-    Public ReadOnly Property AnonymiseDebtorAfterActiveYears_Visible As Boolean Implements ILKConfigurationViewModel.AnonymiseDebtorAfterActiveYears_Visible
+    Public ReadOnly Property AnonymiseDebtorAfterActiveYears_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("AnonymiseDebtorAfterActiveYears")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
@@ -916,7 +916,7 @@ Partial Public Class LKConfigurationViewModel
             End If
         End Get
     End Property
-    Public ReadOnly Property AnonymiseTeacherAfterActiveYears_Label As String Implements ILKConfigurationViewModel.AnonymiseTeacherAfterActiveYears_Label
+    Public ReadOnly Property AnonymiseTeacherAfterActiveYears_Label As String
         Get
             Dim result = ""
             If Not UserGetLabelDsc("AnonymiseTeacherAfterActiveYears", result) Then
@@ -925,7 +925,7 @@ Partial Public Class LKConfigurationViewModel
             Return result
         End Get
     End Property
-    Public ReadOnly Property AnonymiseTeacherAfterActiveYears_Visible As Boolean Implements ILKConfigurationViewModel.AnonymiseTeacherAfterActiveYears_Visible
+    Public ReadOnly Property AnonymiseTeacherAfterActiveYears_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("AnonymiseTeacherAfterActiveYears")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
@@ -951,7 +951,7 @@ Partial Public Class LKConfigurationViewModel
             End If
         End Get
     End Property
-    Public ReadOnly Property TwitterFeed_Label As String Implements ILKConfigurationViewModel.TwitterFeed_Label
+    Public ReadOnly Property TwitterFeed_Label As String
         Get
             Dim result = ""
             ' The label key matches the property name, as for every other setting.

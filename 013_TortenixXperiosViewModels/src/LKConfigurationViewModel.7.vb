@@ -44,7 +44,7 @@ Partial Public Class LKConfigurationViewModel
     ''' Bindings always get text here. In the designer, or before the model is set, a fixed
     ''' placeholder is returned instead of reading the model.
     ''' </summary>
-    Public ReadOnly Property PupilConsent1Label() As String
+    Public ReadOnly Property PupilConsent1Label() As String Implements ILKConfigurationViewModel.PupilConsent1Label
         Get
             ' The placeholder is never empty. Under Notspecified, PupilConsent1Label_Visible
             ' therefore reports True in the designer and while the model is Nothing.
@@ -101,7 +101,7 @@ Partial Public Class LKConfigurationViewModel
 
 #Region " PupilConsent2Label "
 
-    Public ReadOnly Property PupilConsent2Label() As String
+    Public ReadOnly Property PupilConsent2Label() As String Implements ILKConfigurationViewModel.PupilConsent2Label
         Get
             ' This works as for PupilConsent1Label: the placeholder keeps
             ' PupilConsent2Label_Visible True when there is no model.
@@ -152,7 +152,7 @@ Partial Public Class LKConfigurationViewModel
 
 #Region " PupilConsent3Label "
 
-    Public ReadOnly Property PupilConsent3Label() As String
+    Public ReadOnly Property PupilConsent3Label() As String Implements ILKConfigurationViewModel.PupilConsent3Label
         Get
             ' This placeholder is never empty, so the field shows in the designer under
             ' Notspecified.
@@ -201,7 +201,7 @@ Partial Public Class LKConfigurationViewModel
 
 #Region " PupilConsent4Label "
 
-    Public ReadOnly Property PupilConsent4Label() As String
+    Public ReadOnly Property PupilConsent4Label() As String Implements ILKConfigurationViewModel.PupilConsent4Label
         Get
             ' This placeholder is never empty, so the field shows in the designer under
             ' Notspecified.
@@ -250,7 +250,7 @@ Partial Public Class LKConfigurationViewModel
 
 #Region " PupilConsent5Label "
 
-    Public ReadOnly Property PupilConsent5Label() As String
+    Public ReadOnly Property PupilConsent5Label() As String Implements ILKConfigurationViewModel.PupilConsent5Label
         Get
             ' This placeholder is never empty, so the field shows in the designer under
             ' Notspecified.
@@ -299,7 +299,7 @@ Partial Public Class LKConfigurationViewModel
 
 #Region " PupilConsent6Label "
 
-    Public ReadOnly Property PupilConsent6Label() As String
+    Public ReadOnly Property PupilConsent6Label() As String Implements ILKConfigurationViewModel.PupilConsent6Label
         Get
             ' This placeholder is never empty, so the field shows in the designer under
             ' Notspecified.
@@ -348,7 +348,7 @@ Partial Public Class LKConfigurationViewModel
 
 #Region " PupilConsent1Question "
 
-    Public ReadOnly Property PupilConsent1Question() As String
+    Public ReadOnly Property PupilConsent1Question() As String Implements ILKConfigurationViewModel.PupilConsent1Question
         Get
             ' Questions follow the same rule as labels: a non-empty placeholder when there is
             ' no model or in design mode.
@@ -400,7 +400,7 @@ Partial Public Class LKConfigurationViewModel
 
 #Region " PupilConsent2Question "
 
-    Public ReadOnly Property PupilConsent2Question() As String
+    Public ReadOnly Property PupilConsent2Question() As String Implements ILKConfigurationViewModel.PupilConsent2Question
         Get
             ' This placeholder is never empty, so the question shows in the designer under
             ' Notspecified.
@@ -449,7 +449,7 @@ Partial Public Class LKConfigurationViewModel
 
 #Region " PupilConsent3Question "
 
-    Public ReadOnly Property PupilConsent3Question() As String
+    Public ReadOnly Property PupilConsent3Question() As String Implements ILKConfigurationViewModel.PupilConsent3Question
         Get
             ' This placeholder is never empty, so the question shows in the designer under
             ' Notspecified.
@@ -498,7 +498,7 @@ Partial Public Class LKConfigurationViewModel
 
 #Region " PupilConsent4Question "
 
-    Public ReadOnly Property PupilConsent4Question() As String
+    Public ReadOnly Property PupilConsent4Question() As String Implements ILKConfigurationViewModel.PupilConsent4Question
         Get
             ' This placeholder is never empty, so the question shows in the designer under
             ' Notspecified.
@@ -547,7 +547,7 @@ Partial Public Class LKConfigurationViewModel
 
 #Region " PupilConsent5Question "
 
-    Public ReadOnly Property PupilConsent5Question() As String
+    Public ReadOnly Property PupilConsent5Question() As String Implements ILKConfigurationViewModel.PupilConsent5Question
         Get
             ' This placeholder is never empty, so the question shows in the designer under
             ' Notspecified.
@@ -596,7 +596,7 @@ Partial Public Class LKConfigurationViewModel
 
 #Region " PupilConsent6Question "
 
-    Public ReadOnly Property PupilConsent6Question() As String
+    Public ReadOnly Property PupilConsent6Question() As String Implements ILKConfigurationViewModel.PupilConsent6Question
         Get
             ' This placeholder is never empty, so the question shows in the designer under
             ' Notspecified.
@@ -649,7 +649,7 @@ Partial Public Class LKConfigurationViewModel
     ''' PupilConsent1ServiceTypeCategoryGroup:  
     ''' BO Default value:  1 
     ''' </summary>
-    Public ReadOnly Property PupilConsent1ServiceTypeCategoryGroup() As Integer
+    Public ReadOnly Property PupilConsent1ServiceTypeCategoryGroup() As Integer Implements ILKConfigurationViewModel.PupilConsent1ServiceTypeCategoryGroup
         Get
             ' With no model, or in design mode, the group reads as 1, the same as the default
             ' in the summary. That is the Centre Tuition bit, so the formatted text is "Centre
@@ -981,7 +981,7 @@ Partial Public Class LKConfigurationViewModel
     ''' PupilConsent2ServiceTypeCategoryGroup:  
     ''' BO Default value:  1 
     ''' </summary>
-    Public ReadOnly Property PupilConsent2ServiceTypeCategoryGroup() As Integer
+    Public ReadOnly Property PupilConsent2ServiceTypeCategoryGroup() As Integer Implements ILKConfigurationViewModel.PupilConsent2ServiceTypeCategoryGroup
         Get
             ' Like group 1, this reads as 1 (Centre Tuition) in the designer or without a
             ' model.

@@ -18,7 +18,7 @@ Partial Public Class LKConfigurationViewModel
     ''' <summary>
     ''' Model
     ''' </summary>
-    Public Overloads Property LKConfigurationModel As LKConfigurationModel
+    Public Overloads Property LKConfigurationModel As LKConfigurationModel Implements ILKConfigurationViewModel.LKConfigurationModel
         Get
             ' DirectCast throws InvalidCastException if the base holds a model of another
             ' type. A Nothing base gives Nothing, which every field getter below checks before
@@ -81,7 +81,7 @@ Partial Public Class LKConfigurationViewModel
         End Get
 
     End Property
-    Public ReadOnly Property BusinessName As String
+    Public ReadOnly Property BusinessName As String Implements ILKConfigurationViewModel.BusinessName
         Get
 
             ' Design mode and a missing model return a bracketed sample instead of reading the
@@ -133,7 +133,7 @@ Partial Public Class LKConfigurationViewModel
         End Get
 
     End Property
-    Public ReadOnly Property AddressLine1 As String
+    Public ReadOnly Property AddressLine1 As String Implements ILKConfigurationViewModel.AddressLine1
         Get
 
             If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return "(AddressLine1 Value)"
@@ -177,7 +177,7 @@ Partial Public Class LKConfigurationViewModel
         End Get
 
     End Property
-    Public ReadOnly Property AddressLine2 As String
+    Public ReadOnly Property AddressLine2 As String Implements ILKConfigurationViewModel.AddressLine2
         Get
 
             If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return "(AddressLine2 Value)"
@@ -221,7 +221,7 @@ Partial Public Class LKConfigurationViewModel
         End Get
 
     End Property
-    Public ReadOnly Property Town As String
+    Public ReadOnly Property Town As String Implements ILKConfigurationViewModel.Town
         Get
 
             If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return "(Town Value)"
@@ -265,7 +265,7 @@ Partial Public Class LKConfigurationViewModel
         End Get
 
     End Property
-    Public ReadOnly Property County As String
+    Public ReadOnly Property County As String Implements ILKConfigurationViewModel.County
         Get
 
             If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return "(County Value)"
@@ -309,7 +309,7 @@ Partial Public Class LKConfigurationViewModel
         End Get
 
     End Property
-    Public ReadOnly Property RegionOrState As String
+    Public ReadOnly Property RegionOrState As String Implements ILKConfigurationViewModel.RegionOrState
         Get
 
             If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return "(RegionOrState Value)"
@@ -353,7 +353,7 @@ Partial Public Class LKConfigurationViewModel
         End Get
 
     End Property
-    Public ReadOnly Property CountryCode As String
+    Public ReadOnly Property CountryCode As String Implements ILKConfigurationViewModel.CountryCode
         Get
 
             If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return "(CountryCode Value)"
@@ -397,7 +397,7 @@ Partial Public Class LKConfigurationViewModel
         End Get
 
     End Property
-    Public ReadOnly Property PostCode As String
+    Public ReadOnly Property PostCode As String Implements ILKConfigurationViewModel.PostCode
         Get
 
             If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return "(PostCode Value)"
@@ -441,7 +441,7 @@ Partial Public Class LKConfigurationViewModel
         End Get
 
     End Property
-    Public ReadOnly Property TelNo As String
+    Public ReadOnly Property TelNo As String Implements ILKConfigurationViewModel.TelNo
         Get
 
             If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return "(TelNo Value)"
@@ -485,7 +485,7 @@ Partial Public Class LKConfigurationViewModel
         End Get
 
     End Property
-    Public ReadOnly Property EmailAddress As String
+    Public ReadOnly Property EmailAddress As String Implements ILKConfigurationViewModel.EmailAddress
         Get
 
             If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return "(EmailAddress Value)"
@@ -529,7 +529,7 @@ Partial Public Class LKConfigurationViewModel
         End Get
 
     End Property
-    Public ReadOnly Property CultureCode As String
+    Public ReadOnly Property CultureCode As String Implements ILKConfigurationViewModel.CultureCode
         Get
 
             If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return "(CultureCode Value)"
@@ -573,7 +573,7 @@ Partial Public Class LKConfigurationViewModel
         End Get
 
     End Property
-    Public ReadOnly Property Language As System.Guid
+    Public ReadOnly Property Language As System.Guid Implements ILKConfigurationViewModel.Language
         Get
 
             If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
@@ -615,7 +615,7 @@ Partial Public Class LKConfigurationViewModel
         End Get
 
     End Property
-    Public ReadOnly Property CompanyNo As String
+    Public ReadOnly Property CompanyNo As String Implements ILKConfigurationViewModel.CompanyNo
         Get
 
             If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return "(CompanyNo Value)"
@@ -659,7 +659,7 @@ Partial Public Class LKConfigurationViewModel
         End Get
 
     End Property
-    Public ReadOnly Property VATNumber As String
+    Public ReadOnly Property VATNumber As String Implements ILKConfigurationViewModel.VATNumber
         Get
 
             If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return "(VATNumber Value)"
@@ -703,7 +703,7 @@ Partial Public Class LKConfigurationViewModel
         End Get
 
     End Property
-    Public ReadOnly Property EducationSector As String
+    Public ReadOnly Property EducationSector As String Implements ILKConfigurationViewModel.EducationSector
         Get
 
             ' The design-time sample is the code "D", so the designer shows "Dance" in
@@ -873,7 +873,7 @@ Partial Public Class LKConfigurationViewModel
         End Get
 
     End Property
-    Public ReadOnly Property UseArea As Boolean
+    Public ReadOnly Property UseArea As Boolean Implements ILKConfigurationViewModel.UseArea
         Get
 
             ' The Use flags read False at design time and when there is no model, so optional
@@ -918,7 +918,7 @@ Partial Public Class LKConfigurationViewModel
         End Get
 
     End Property
-    Public ReadOnly Property UseDepartment As Boolean
+    Public ReadOnly Property UseDepartment As Boolean Implements ILKConfigurationViewModel.UseDepartment
         Get
 
             If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return False
@@ -958,7 +958,7 @@ Partial Public Class LKConfigurationViewModel
         End Get
 
     End Property
-    Public ReadOnly Property UseCreditReason As Boolean
+    Public ReadOnly Property UseCreditReason As Boolean Implements ILKConfigurationViewModel.UseCreditReason
         Get
 
             If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return False
@@ -998,7 +998,7 @@ Partial Public Class LKConfigurationViewModel
         End Get
 
     End Property
-    Public ReadOnly Property UseFunding As Boolean
+    Public ReadOnly Property UseFunding As Boolean Implements ILKConfigurationViewModel.UseFunding
         Get
 
             If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return False
@@ -1038,7 +1038,7 @@ Partial Public Class LKConfigurationViewModel
         End Get
 
     End Property
-    Public ReadOnly Property UseRemission As Boolean
+    Public ReadOnly Property UseRemission As Boolean Implements ILKConfigurationViewModel.UseRemission
         Get
 
             If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return False
@@ -1078,7 +1078,7 @@ Partial Public Class LKConfigurationViewModel
         End Get
 
     End Property
-    Public ReadOnly Property UseSubsidy As Boolean
+    Public ReadOnly Property UseSubsidy As Boolean Implements ILKConfigurationViewModel.UseSubsidy
         Get
 
             If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return False
@@ -1118,7 +1118,7 @@ Partial Public Class LKConfigurationViewModel
         End Get
 
     End Property
-    Public ReadOnly Property UseGroups As Boolean
+    Public ReadOnly Property UseGroups As Boolean Implements ILKConfigurationViewModel.UseGroups
         Get
 
             If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return False
@@ -1158,7 +1158,7 @@ Partial Public Class LKConfigurationViewModel
         End Get
 
     End Property
-    Public ReadOnly Property UseFaculty As Boolean
+    Public ReadOnly Property UseFaculty As Boolean Implements ILKConfigurationViewModel.UseFaculty
         Get
 
             If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return False
@@ -1198,7 +1198,7 @@ Partial Public Class LKConfigurationViewModel
         End Get
 
     End Property
-    Public ReadOnly Property UseEthnicGroups As Boolean
+    Public ReadOnly Property UseEthnicGroups As Boolean Implements ILKConfigurationViewModel.UseEthnicGroups
         Get
 
             If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return False
@@ -1238,7 +1238,7 @@ Partial Public Class LKConfigurationViewModel
         End Get
 
     End Property
-    Public ReadOnly Property UsePupilSchools As Boolean
+    Public ReadOnly Property UsePupilSchools As Boolean Implements ILKConfigurationViewModel.UsePupilSchools
         Get
 
             If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return False

@@ -1,7 +1,7 @@
 Imports Tortenix.Xperios.Client.Extensions
 Imports Tortenix.Xperios.Core
 
-Partial Public Class PupilActivityListViewModelCollection : Inherits ListBaseViewModelCollection(Of IPupilActivityViewModel) : Implements IPupilActivityViewModelCollection, IActivityClientViewModel, IExcelViewModel
+Partial Public Class PupilActivityViewModelCollection : Inherits ListBaseViewModelCollection(Of IPupilActivityViewModel) : Implements IPupilActivityViewModelCollection, IActivityClientViewModel, IExcelViewModel
 
     Public Async Function InitViewModelAsync() As System.Threading.Tasks.Task(Of ServerReplyContext)
 

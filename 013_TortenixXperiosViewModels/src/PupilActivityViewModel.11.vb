@@ -7,7 +7,7 @@ Partial Public MustInherit Class PupilActivityViewModel
     ''' <summary>
     ''' Gets the parent activity owner view model
     ''' </summary>
-    Public Async Function GetActivityOwnerAsync(OwnerID As Guid) As Task(Of IActivityServiceViewModel)
+    Public Async Function GetActivityOwnerAsync(OwnerID As Guid) As Task(Of IActivityServiceViewModel) Implements IPupilActivityViewModel.GetActivityOwnerAsync
         ' The type flags are tested in this order and the first match wins. The loaded parent is
         ' reused only when its kind matches this record's kind; otherwise the owner is fetched by
         ' OwnerID.

@@ -87,7 +87,7 @@ Partial Public MustInherit Class PupilActivityViewModel
     ''' Uses the parent contact's debtor view model when the parent is a debtor, otherwise builds
     ''' one from the Debtor ID.
     ''' </summary>
-    Public Async Function LoadLookupDebtorAsync() As Task(Of ServerReplyContext)
+    Public Async Function LoadLookupDebtorAsync() As Task(Of ServerReplyContext) Implements IPupilActivityViewModel.LoadLookupDebtorAsync
 
         ' Returned unchanged when nothing is fetched, such as with no parent debtor and an empty
         ' or null Debtor ID.
@@ -135,7 +135,7 @@ Partial Public MustInherit Class PupilActivityViewModel
 
 
 
-    Public Async Function LoadLookupBookerAsync() As Task(Of ServerReplyContext)
+    Public Async Function LoadLookupBookerAsync() As Task(Of ServerReplyContext) Implements IPupilActivityViewModel.LoadLookupBookerAsync
         Dim ServerReply As New ServerReplyContext
 
         ' The field is set before the await, so a second call during the load skips the fetch;

@@ -23,7 +23,7 @@ Partial Public MustInherit Class PupilActivityViewModel
         End Set
     End Property
 
-    Public ReadOnly Property ParentCollection As PupilActivityViewModelCollection
+    Public ReadOnly Property ParentCollection As PupilActivityViewModelCollection Implements IPupilActivityViewModel.ParentCollection
         Get
             ' CType throws InvalidCastException if the parent list collection is of another
             ' type. A parent of Nothing comes back as Nothing, and ShowDebtor and ShowBooker
@@ -32,7 +32,7 @@ Partial Public MustInherit Class PupilActivityViewModel
         End Get
     End Property
 
-    Public ReadOnly Property PupilActivityModel As PupilActivityModel
+    Public ReadOnly Property PupilActivityModel As PupilActivityModel Implements IPupilActivityViewModel.PupilActivityModel
         Get
             ' Same cast rule as ParentCollection: the item model must be a PupilActivityModel
             ' or this throws.

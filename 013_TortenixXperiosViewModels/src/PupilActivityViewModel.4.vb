@@ -83,7 +83,7 @@ Partial Public MustInherit Class PupilActivityViewModel
 #End Region
 
 
-    Public Overridable Property [LedgerCode]() As System.Nullable(Of System.Guid)
+    Public Overridable Property [LedgerCode]() As System.Nullable(Of System.Guid) Implements IPupilActivityViewModel.LedgerCode
 
     Public Overridable ReadOnly Property LedgerCode_Label() As String
 
@@ -134,7 +134,7 @@ Partial Public MustInherit Class PupilActivityViewModel
     Public Overridable ReadOnly Property DepositDate_ToolTip() As String
 
 
-    Public Overridable ReadOnly Property DepositHeld() As Decimal
+    Public Overridable ReadOnly Property DepositHeld() As Decimal Implements IPupilActivityViewModel.DepositHeld
 
     Public Overridable ReadOnly Property DepositHeld_Formatted() As String
 
@@ -147,12 +147,12 @@ Partial Public MustInherit Class PupilActivityViewModel
     Public Overridable ReadOnly Property DepositHeld_ToolTip() As String
 
 
-    Public Overridable ReadOnly Property DepositOffered() As Boolean
+    Public Overridable ReadOnly Property DepositOffered() As Boolean Implements IPupilActivityViewModel.DepositOffered
 
 #End Region
 #Region " EditActivity "
 
-    Public Overridable Property EditActivity() As Boolean
+    Public Overridable Property EditActivity() As Boolean Implements IPupilActivityViewModel.EditActivity
         Get
             Return m_EditActivity
         End Get
@@ -190,13 +190,13 @@ Partial Public MustInherit Class PupilActivityViewModel
 
 #End Region
 
-    Public Property MakeDebtor() As Boolean
+    Public Property MakeDebtor() As Boolean Implements IPupilActivityViewModel.MakeDebtor
 
 
-    Public Property ProcessPupilActivityViewModel() As IProcessPupilActivityViewModel
+    Public Property ProcessPupilActivityViewModel() As IProcessPupilActivityViewModel Implements IPupilActivityViewModel.ProcessPupilActivityViewModel
 
 #Region " In Offer "
-    Public ReadOnly Property IsInOffer() As Boolean
+    Public ReadOnly Property IsInOffer() As Boolean Implements IPupilActivityViewModel.IsInOffer
         Get
             ' Status M is also counted by IsInActivity, so a pupil can be in offer and in activity
             ' at once.
@@ -205,7 +205,7 @@ Partial Public MustInherit Class PupilActivityViewModel
     End Property
 #End Region
 #Region " In Activity "
-    Public ReadOnly Property IsInActivity() As Boolean
+    Public ReadOnly Property IsInActivity() As Boolean Implements IPupilActivityViewModel.IsInActivity
         Get
             ' For a group parent, an A, R or M status counts only while FinishDate is after today,
             ' so a pupil finishing today is already out of the activity. With no FinishDate the
@@ -217,14 +217,14 @@ Partial Public MustInherit Class PupilActivityViewModel
     End Property
 #End Region
 #Region " In Waiting Or Transferred "
-    Public ReadOnly Property IsInWaiting() As Boolean
+    Public ReadOnly Property IsInWaiting() As Boolean Implements IPupilActivityViewModel.IsInWaiting
         Get
             Return (Me.Status = "W" OrElse Me.Status = "L" OrElse Me.Status = "T")
         End Get
     End Property
 #End Region
 #Region " In Waiting Or Transferred Or Validating "
-    Public ReadOnly Property IsInWaitingOrInValidation() As Boolean
+    Public ReadOnly Property IsInWaitingOrInValidation() As Boolean Implements IPupilActivityViewModel.IsInWaitingOrInValidation
         Get
             ' This takes every status in IsInWaiting and adds V and D.
             Return (Me.Status = "W" OrElse Me.Status = "V" OrElse Me.Status = "L" OrElse Me.Status = "T" OrElse Me.Status = "D")
@@ -266,7 +266,7 @@ Partial Public MustInherit Class PupilActivityViewModel
     End Property
 #End Region
 #Region "Selected Tab"
-    Public ReadOnly Property OnFinanceTab() As Boolean
+    Public ReadOnly Property OnFinanceTab() As Boolean Implements IPupilActivityViewModel.OnFinanceTab
         Get
             ' The checks use exact types with Is, so a subclass of a listed type falls through to
             ' False. Each listed type keeps its finance tab at index 1.
@@ -280,7 +280,7 @@ Partial Public MustInherit Class PupilActivityViewModel
          False)))))))
         End Get
     End Property
-    Public ReadOnly Property OnDetailTab() As Boolean
+    Public ReadOnly Property OnDetailTab() As Boolean Implements IPupilActivityViewModel.OnDetailTab
         Get
             Return If(Me.GetType() Is GetType(AuditionApplicantViewModel), SelectedTabIndex = 0,
                If(Me.GetType() Is GetType(EventDelegateViewModel), SelectedTabIndex = 0,
@@ -292,7 +292,7 @@ Partial Public MustInherit Class PupilActivityViewModel
          False)))))))
         End Get
     End Property
-    Public ReadOnly Property OnDiaryTab() As Boolean
+    Public ReadOnly Property OnDiaryTab() As Boolean Implements IPupilActivityViewModel.OnDiaryTab
         Get
             ' Only TuitionApplicantViewModel has a diary tab, at index 5. Every other type returns
             ' False whatever tab is selected.
@@ -308,7 +308,7 @@ Partial Public MustInherit Class PupilActivityViewModel
     End Property
 #End Region
 #Region "PupilDiary"
-    Public ReadOnly Property PupilDiaryViewModels() As IEnumerable(Of DiaryViewModel)
+    Public ReadOnly Property PupilDiaryViewModels() As IEnumerable(Of DiaryViewModel) Implements IPupilActivityViewModel.PupilDiaryViewModels
         Get
             ' On the schedule view the diary is limited to the current plan year as well as to
             ' this activity. This yields Nothing when there is no diary collection. The query is

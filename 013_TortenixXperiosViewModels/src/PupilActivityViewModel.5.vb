@@ -6,7 +6,7 @@ Partial Public MustInherit Class PupilActivityViewModel
     Implements IPupilActivityViewModel
 
 
-    Public Property PerformCalculationOnChange() As Boolean
+    Public Property PerformCalculationOnChange() As Boolean Implements IPupilActivityViewModel.PerformCalculationOnChange
         Get
             Return m_PerformCalculationOnChange
         End Get
@@ -17,7 +17,7 @@ Partial Public MustInherit Class PupilActivityViewModel
         End Set
     End Property
 
-    Public Property CalculationAcademicYearTerm As Guid?
+    Public Property CalculationAcademicYearTerm As Guid? Implements IPupilActivityViewModel.CalculationAcademicYearTerm
         Get
             Return m_CalculationAcademicYearTerm
         End Get
@@ -74,7 +74,7 @@ Partial Public MustInherit Class PupilActivityViewModel
         End Set
     End Property
 
-    Public Property DebtorViewModel As DebtorViewModel
+    Public Property DebtorViewModel As DebtorViewModel Implements IPupilActivityViewModel.DebtorViewModel
         Get
             Return m_DebtorViewModel
         End Get
@@ -86,7 +86,7 @@ Partial Public MustInherit Class PupilActivityViewModel
         End Set
     End Property
 
-    Public Property BookerViewModel As BookerViewModel
+    Public Property BookerViewModel As BookerViewModel Implements IPupilActivityViewModel.BookerViewModel
         Get
             Return m_BookerViewModel
         End Get
@@ -155,7 +155,7 @@ Partial Public MustInherit Class PupilActivityViewModel
 
     End Property
 
-    Public ReadOnly Property RelatedInvoices As IEnumerable(Of IContactLedgerViewModel)
+    Public ReadOnly Property RelatedInvoices As IEnumerable(Of IContactLedgerViewModel) Implements IPupilActivityViewModel.RelatedInvoices
         Get
             If ParentCollection.ContactLedgerViewModelCollection.VmList.Count <> 0 Then
                 ' Only sundry invoices whose PupilActivityIDList holds this ActivityID are
@@ -305,7 +305,7 @@ Partial Public MustInherit Class PupilActivityViewModel
         End Get
     End Property
 
-    Public Property InstallmentPlanModel As InstallmentPlanModel
+    Public Property InstallmentPlanModel As InstallmentPlanModel Implements IPupilActivityViewModel.InstallmentPlanModel
         Get
             Return m_InstallmentPlanModel
         End Get
@@ -725,7 +725,7 @@ Partial Public MustInherit Class PupilActivityViewModel
     End Property
 
 
-    Public Property Term1ActivityFinanceViewModel As ActivityFinanceViewModel
+    Public Property Term1ActivityFinanceViewModel As ActivityFinanceViewModel Implements IPupilActivityViewModel.Term1ActivityFinanceViewModel
         Get
             Return m_Term1ActivityFinanceViewModel
         End Get
@@ -738,7 +738,7 @@ Partial Public MustInherit Class PupilActivityViewModel
 
     End Property
 
-    Public Property Term2ActivityFinanceViewModel As ActivityFinanceViewModel
+    Public Property Term2ActivityFinanceViewModel As ActivityFinanceViewModel Implements IPupilActivityViewModel.Term2ActivityFinanceViewModel
         Get
             Return m_Term2ActivityFinanceViewModel
         End Get
@@ -751,7 +751,7 @@ Partial Public MustInherit Class PupilActivityViewModel
 
     End Property
 
-    Public Property Term3ActivityFinanceViewModel As ActivityFinanceViewModel
+    Public Property Term3ActivityFinanceViewModel As ActivityFinanceViewModel Implements IPupilActivityViewModel.Term3ActivityFinanceViewModel
         Get
             Return m_Term3ActivityFinanceViewModel
         End Get
@@ -764,7 +764,7 @@ Partial Public MustInherit Class PupilActivityViewModel
 
     End Property
 
-    Public Property Term4ActivityFinanceViewModel As ActivityFinanceViewModel
+    Public Property Term4ActivityFinanceViewModel As ActivityFinanceViewModel Implements IPupilActivityViewModel.Term4ActivityFinanceViewModel
         Get
             Return m_Term4ActivityFinanceViewModel
         End Get
@@ -777,7 +777,7 @@ Partial Public MustInherit Class PupilActivityViewModel
 
     End Property
 
-    Public Property Term5ActivityFinanceViewModel As ActivityFinanceViewModel
+    Public Property Term5ActivityFinanceViewModel As ActivityFinanceViewModel Implements IPupilActivityViewModel.Term5ActivityFinanceViewModel
         Get
             Return m_Term5ActivityFinanceViewModel
         End Get
@@ -790,7 +790,7 @@ Partial Public MustInherit Class PupilActivityViewModel
 
     End Property
 
-    Public Property Term6ActivityFinanceViewModel As ActivityFinanceViewModel
+    Public Property Term6ActivityFinanceViewModel As ActivityFinanceViewModel Implements IPupilActivityViewModel.Term6ActivityFinanceViewModel
         Get
             Return m_Term6ActivityFinanceViewModel
         End Get

@@ -256,7 +256,7 @@ Partial Public MustInherit Class PupilActivityViewModel
         End Get
     End Property
 
-    Public Overridable ReadOnly Property FirstName As String
+    Public Overridable ReadOnly Property FirstName As String Implements IPupilActivityViewModel.FirstName
         Get
             If Not Bootstrapper.IsDesignMode Then
                 ' At run time this gives Nothing when no lookup row is attached. The designer
@@ -267,7 +267,7 @@ Partial Public MustInherit Class PupilActivityViewModel
             End If
         End Get
     End Property
-    Public Overridable ReadOnly Property LastName As String
+    Public Overridable ReadOnly Property LastName As String Implements IPupilActivityViewModel.LastName
         Get
             If Not Bootstrapper.IsDesignMode Then
                 ' At run time this gives Nothing when no lookup row is attached. The designer
@@ -278,13 +278,13 @@ Partial Public MustInherit Class PupilActivityViewModel
             End If
         End Get
     End Property
-    Public ReadOnly Property PupilName As String
+    Public ReadOnly Property PupilName As String Implements IPupilActivityViewModel.PupilName
         Get
             Return FirstName.CombineWithSpace(LastName)
         End Get
     End Property
 
-    Public ReadOnly Property TeacherFirstName As String
+    Public ReadOnly Property TeacherFirstName As String Implements IPupilActivityViewModel.TeacherFirstName
         Get
             If Not Bootstrapper.IsDesignMode Then
                 ' Same source as the pupil names, with the designer showing
@@ -296,7 +296,7 @@ Partial Public MustInherit Class PupilActivityViewModel
         End Get
     End Property
 
-    Public ReadOnly Property TeacherLastName As String
+    Public ReadOnly Property TeacherLastName As String Implements IPupilActivityViewModel.TeacherLastName
         Get
             If Not Bootstrapper.IsDesignMode Then
                 Return LKPupilActivityViewModel?.GetValue(Of String)("TeacherLastName")
@@ -306,7 +306,7 @@ Partial Public MustInherit Class PupilActivityViewModel
         End Get
     End Property
 
-    Public ReadOnly Property TeacherName As String
+    Public ReadOnly Property TeacherName As String Implements IPupilActivityViewModel.TeacherName
         Get
             ' With no TeacherID the name is empty, even if the lookup row still carries
             ' teacher names.
@@ -315,7 +315,7 @@ Partial Public MustInherit Class PupilActivityViewModel
         End Get
     End Property
 
-    Public ReadOnly Property PaidValue As Decimal
+    Public ReadOnly Property PaidValue As Decimal Implements IPupilActivityViewModel.PaidValue
         Get
             If Not Bootstrapper.IsDesignMode Then
                 ' A missing row reads as 0 rather than Nothing, because a Decimal cannot be
@@ -328,7 +328,7 @@ Partial Public MustInherit Class PupilActivityViewModel
         End Get
     End Property
 
-    Public ReadOnly Property TransValue As Decimal
+    Public ReadOnly Property TransValue As Decimal Implements IPupilActivityViewModel.TransValue
         Get
             If Not Bootstrapper.IsDesignMode Then
                 ' A missing row reads as 0, so with no row the balance works out to 0 - 0 = 0.
@@ -348,7 +348,7 @@ Partial Public MustInherit Class PupilActivityViewModel
         End Get
     End Property
 
-    Public ReadOnly Property Balance As Decimal
+    Public ReadOnly Property Balance As Decimal Implements IPupilActivityViewModel.Balance
         Get
             ' For example, TransValue 120.00 and PaidValue 45.50 give 74.50 owed. An
             ' overpayment of 130.00 against 100.00 gives -30.00. A negative result means more

@@ -480,7 +480,7 @@ Partial Public MustInherit Class PupilActivityViewModel
         End Get
     End Property
 
-    Public Overridable ReadOnly Property VenueName As String
+    Public Overridable ReadOnly Property VenueName As String Implements IPupilActivityViewModel.VenueName
         Get
             ' The base row has no venue and returns an empty string; subclasses that have a
             ' venue override this.
@@ -488,7 +488,7 @@ Partial Public MustInherit Class PupilActivityViewModel
         End Get
     End Property
 
-    Public ReadOnly Property ActivityType As String
+    Public ReadOnly Property ActivityType As String Implements IPupilActivityViewModel.ActivityType
         Get
             Select Case ServiceTypeCategory
                 Case ServiceTypeModel.ServiceTypeCategoryEnum.Audition
@@ -530,7 +530,7 @@ Partial Public MustInherit Class PupilActivityViewModel
     ''' here must stay in step with the categories in ActivityType; a category added there needs
     ''' a matching branch here.
     ''' </summary>
-    Public ReadOnly Property ActivityID As Guid
+    Public ReadOnly Property ActivityID As Guid Implements IPupilActivityViewModel.ActivityID
         Get
             Try
                 Select Case ServiceTypeCategory
@@ -586,7 +586,7 @@ Partial Public MustInherit Class PupilActivityViewModel
         End Get
     End Property
 
-    Public Property TeacherSummaryList As List(Of ITeacherSummary)
+    Public Property TeacherSummaryList As List(Of ITeacherSummary) Implements IPupilActivityViewModel.TeacherSummaryList
         Get
             Return m_TeacherSummaryList
         End Get
@@ -711,20 +711,20 @@ Partial Public MustInherit Class PupilActivityViewModel
         End Get
     End Property
 
-    Public ReadOnly Property IsTuitionServiceType As Boolean
+    Public ReadOnly Property IsTuitionServiceType As Boolean Implements IPupilActivityViewModel.IsTuitionServiceType
         Get
             ' Covers IndirectTuition plus the five direct categories; Allowance is excluded.
             Return IsIndirectTuitionServiceType OrElse IsDirectTuitionServiceType
         End Get
     End Property
 
-    Public ReadOnly Property IsIndirectTuitionServiceType As Boolean
+    Public ReadOnly Property IsIndirectTuitionServiceType As Boolean Implements IPupilActivityViewModel.IsIndirectTuitionServiceType
         Get
             Return ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.IndirectTuition
         End Get
     End Property
 
-    Public ReadOnly Property IsDirectTuitionServiceType As Boolean
+    Public ReadOnly Property IsDirectTuitionServiceType As Boolean Implements IPupilActivityViewModel.IsDirectTuitionServiceType
         Get
             ' Excludes both IndirectTuition and Allowance.
             Return ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.CentreOneToOne OrElse
@@ -735,27 +735,27 @@ Partial Public MustInherit Class PupilActivityViewModel
         End Get
     End Property
 
-    Public ReadOnly Property IsCentreDirectTuitionServiceType As Boolean
+    Public ReadOnly Property IsCentreDirectTuitionServiceType As Boolean Implements IPupilActivityViewModel.IsCentreDirectTuitionServiceType
         Get
             Return ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.CentreOneToOne OrElse
                 ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.CentreSmallGroup
         End Get
     End Property
 
-    Public ReadOnly Property IsSchoolDirectTuitionServiceType As Boolean
+    Public ReadOnly Property IsSchoolDirectTuitionServiceType As Boolean Implements IPupilActivityViewModel.IsSchoolDirectTuitionServiceType
         Get
             Return ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.School1To1 OrElse
                 ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.SchoolSmallGroup
         End Get
     End Property
 
-    Public ReadOnly Property IsHomeDirectTuitionServiceType As Boolean
+    Public ReadOnly Property IsHomeDirectTuitionServiceType As Boolean Implements IPupilActivityViewModel.IsHomeDirectTuitionServiceType
         Get
             Return ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Home1To1
         End Get
     End Property
 
-    Public ReadOnly Property Is1to1TuitionServiceType As Boolean
+    Public ReadOnly Property Is1to1TuitionServiceType As Boolean Implements IPupilActivityViewModel.Is1to1TuitionServiceType
         Get
             ' Excludes both small-group categories and Allowance.
             Return ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.CentreOneToOne OrElse
@@ -764,62 +764,62 @@ Partial Public MustInherit Class PupilActivityViewModel
         End Get
     End Property
 
-    Public ReadOnly Property IsAllowanceServiceType As Boolean
+    Public ReadOnly Property IsAllowanceServiceType As Boolean Implements IPupilActivityViewModel.IsAllowanceServiceType
         Get
             Return ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Allowance
         End Get
     End Property
 
-    Public ReadOnly Property IsAuditionServiceType As Boolean
+    Public ReadOnly Property IsAuditionServiceType As Boolean Implements IPupilActivityViewModel.IsAuditionServiceType
         Get
             Return ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Audition
         End Get
     End Property
 
-    Public ReadOnly Property IsEventServiceType As Boolean
+    Public ReadOnly Property IsEventServiceType As Boolean Implements IPupilActivityViewModel.IsEventServiceType
         Get
             Return ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Event
         End Get
     End Property
 
-    Public ReadOnly Property IsExamSessionServiceType As Boolean
+    Public ReadOnly Property IsExamSessionServiceType As Boolean Implements IPupilActivityViewModel.IsExamSessionServiceType
         Get
             Return ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.ExamSession
         End Get
     End Property
 
-    Public ReadOnly Property IsGroupServiceType As Boolean
+    Public ReadOnly Property IsGroupServiceType As Boolean Implements IPupilActivityViewModel.IsGroupServiceType
         Get
             Return ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Group
         End Get
     End Property
 
-    Public ReadOnly Property IsResourceHireServiceType As Boolean
+    Public ReadOnly Property IsResourceHireServiceType As Boolean Implements IPupilActivityViewModel.IsResourceHireServiceType
         Get
             Return ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.PupVenueHire OrElse
                 ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.OrgVenueHire
         End Get
     End Property
 
-    Public ReadOnly Property IsPupilResourceHireServiceType As Boolean
+    Public ReadOnly Property IsPupilResourceHireServiceType As Boolean Implements IPupilActivityViewModel.IsPupilResourceHireServiceType
         Get
             Return ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.PupVenueHire
         End Get
     End Property
 
-    Public ReadOnly Property IsOrganisationResourceHireServiceType As Boolean
+    Public ReadOnly Property IsOrganisationResourceHireServiceType As Boolean Implements IPupilActivityViewModel.IsOrganisationResourceHireServiceType
         Get
             Return ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.OrgVenueHire
         End Get
     End Property
 
-    Public ReadOnly Property IsStudyServiceType As Boolean
+    Public ReadOnly Property IsStudyServiceType As Boolean Implements IPupilActivityViewModel.IsStudyServiceType
         Get
             Return ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Study
         End Get
     End Property
 
-    Public ReadOnly Property IsSingleTeacherServiceType As Boolean
+    Public ReadOnly Property IsSingleTeacherServiceType As Boolean Implements IPupilActivityViewModel.IsSingleTeacherServiceType
         Get
             ' Differs from Is1to1TuitionServiceType only in also including Allowance.
             Return ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Allowance OrElse
@@ -829,49 +829,49 @@ Partial Public MustInherit Class PupilActivityViewModel
         End Get
     End Property
 
-    Public ReadOnly Property IsAuditionMemberType As Boolean
+    Public ReadOnly Property IsAuditionMemberType As Boolean Implements IPupilActivityViewModel.IsAuditionMemberType
         Get
             Return Me.GetType().IsAssignableFrom(GetType(AuditionApplicantViewModel))
         End Get
     End Property
 
-    Public ReadOnly Property IsEventDelegateType As Boolean
+    Public ReadOnly Property IsEventDelegateType As Boolean Implements IPupilActivityViewModel.IsEventDelegateType
         Get
             Return Me.GetType().IsAssignableFrom(GetType(EventDelegateViewModel))
         End Get
     End Property
 
-    Public ReadOnly Property IsExamSessionApplicantType As Boolean
+    Public ReadOnly Property IsExamSessionApplicantType As Boolean Implements IPupilActivityViewModel.IsExamSessionApplicantType
         Get
             Return Me.GetType().IsAssignableFrom(GetType(ExamSessionApplicantViewModel))
         End Get
     End Property
 
-    Public ReadOnly Property IsGroupMemberType As Boolean
+    Public ReadOnly Property IsGroupMemberType As Boolean Implements IPupilActivityViewModel.IsGroupMemberType
         Get
             Return Me.GetType().IsAssignableFrom(GetType(GroupMemberViewModel))
         End Get
     End Property
 
-    Public ReadOnly Property IsHireType As Boolean
+    Public ReadOnly Property IsHireType As Boolean Implements IPupilActivityViewModel.IsHireType
         Get
             Return Me.GetType().IsAssignableFrom(GetType(HireViewModel))
         End Get
     End Property
 
-    Public ReadOnly Property IsPurchaseType As Boolean
+    Public ReadOnly Property IsPurchaseType As Boolean Implements IPupilActivityViewModel.IsPurchaseType
         Get
             Return Me.GetType().IsAssignableFrom(GetType(PurchaseViewModel))
         End Get
     End Property
 
-    Public ReadOnly Property IsStudyMemberType As Boolean
+    Public ReadOnly Property IsStudyMemberType As Boolean Implements IPupilActivityViewModel.IsStudyMemberType
         Get
             Return Me.GetType().IsAssignableFrom(GetType(StudyMemberViewModel))
         End Get
     End Property
 
-    Public ReadOnly Property IsTuitionApplicantType As Boolean
+    Public ReadOnly Property IsTuitionApplicantType As Boolean Implements IPupilActivityViewModel.IsTuitionApplicantType
         Get
             Return Me.GetType().IsAssignableFrom(GetType(TuitionApplicantViewModel))
         End Get

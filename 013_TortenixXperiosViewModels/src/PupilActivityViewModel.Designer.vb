@@ -718,7 +718,7 @@ Partial Public MustInherit Class PupilActivityViewModel
 #Region "Properties for SchoolID"
 
     Private _SchoolID As System.Nullable(Of System.Guid)
-    Public Overridable Property SchoolID As System.Nullable(Of System.Guid)
+    Public Overridable Property SchoolID As System.Nullable(Of System.Guid) Implements IPupilActivityViewModel.SchoolID
         Get
             Return _SchoolID
         End Get
@@ -763,7 +763,7 @@ Partial Public MustInherit Class PupilActivityViewModel
 #Region "Properties for CentreID"
 
     Private _CentreID As System.Nullable(Of System.Guid)
-    Public Overridable Property CentreID As System.Nullable(Of System.Guid)
+    Public Overridable Property CentreID As System.Nullable(Of System.Guid) Implements IPupilActivityViewModel.CentreID
         Get
             Return _CentreID
         End Get

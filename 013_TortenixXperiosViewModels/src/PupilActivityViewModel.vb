@@ -5,7 +5,7 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 Imports SkiaSharp
 
-Partial Public Class PupilActivityViewModel
+Partial Public Class PupilActivityViewModelCollection
     Implements IPupilActivityViewModelCollection
     Implements IActivityClientViewModel
     Implements IExcelViewModel

@@ -11,7 +11,7 @@ Partial Public Class PupilActivityViewModelCollection
     ''' Loads the seven pick-lists once for editing, one request after another. It returns True
     ''' even when a lookup fails, so callers cannot detect a failed lookup from the result.
     ''' </summary>
-    Public Overrides Async Function LoadLookupsAsync() As Task(Of Boolean)
+    Public Overrides Async Function LoadLookupsAsync() As Task(Of Boolean) Implements IPupilActivityViewModelCollection.LoadLookupsAsync
 
         ' LookupsLoaded is set only after all seven lists are assigned. If any await throws
         ' partway through, the flag stays False and the next call reloads every list.

@@ -138,7 +138,6 @@ Partial Public Class PupilActivityViewModelCollection : Inherits ListBaseViewMod
 		End Set
 	End Property
 
-	Private m_FilterBy As FilterByEnum
 	<Category("Filters")>
 	<Bindable(True)>
 	Public Property FilterBy() As FilterByEnum
@@ -910,9 +909,7 @@ Partial Public Class PupilActivityViewModelCollection : Inherits ListBaseViewMod
 #End Region
 
 
-	Private m_FilterServiceTypeCategorySet As ServiceTypeModel.ServiceTypeCategorySetEnum
 
-	Private m_ApplicationSortOrder As ApplicationSortOrderEnum
 
 
 #Region "AvailableViewModel == true Logic"
@@ -923,7 +920,6 @@ Partial Public Class PupilActivityViewModelCollection : Inherits ListBaseViewMod
 
 #Region "PupilActivityViewMode by the Activity ServiceType Category, (allows different filters and column & Form displays)"
 
-	Private m_PupilActivityViewMode As IPupilActivityViewModelCollection.PupilActivityViewModeEnum
 
 #End Region
 
@@ -939,11 +935,9 @@ Partial Public Class PupilActivityViewModelCollection : Inherits ListBaseViewMod
 
 	Private _LoadingPupilActivitytList As Boolean
 
-	Private m_ShowLoadingProgress As Boolean
 
 #Region "Activity Date Sync Logic: Makes sure that a changed date in the Activty View filter by Date can be applied to all newly loaded records"
 
-	Private m_ProvidedSelectedDate As Date
 
 #End Region
 
@@ -983,7 +977,7 @@ Partial Public Class PupilActivityViewModelCollection : Inherits ListBaseViewMod
 		End Set
 	End Property
 
-	ReadOnly Property DiaryViewModelCollection As DiaryViewModelCollection
+	ReadOnly Property DiaryViewModelCollection As DiaryViewModelCollection Implements IActivityClientViewModel.DiaryViewModelCollection
 		Get
 			' This uses the same root lookup as ContactLedgerViewModelCollection. It returns
 			' Nothing after the error message when the root is missing or of another type.
@@ -996,7 +990,7 @@ Partial Public Class PupilActivityViewModelCollection : Inherits ListBaseViewMod
 		End Get
 	End Property
 
-	ReadOnly Property ContactActivityViewModelCollection As ContactActivityViewModelCollection
+	ReadOnly Property ContactActivityViewModelCollection As ContactActivityViewModelCollection Implements IActivityClientViewModel.ContactActivityViewModelCollection
 		Get
 			' This is the same root lookup, with the same Nothing result on failure.
 			If GetType(IActivityServiceViewModel).IsAssignableFrom(Me.RootViewModel?.GetType) Then
@@ -1059,7 +1053,7 @@ Partial Public Class PupilActivityViewModelCollection : Inherits ListBaseViewMod
 	''' <value></value>
 	''' <returns></returns>
 	''' <remarks></remarks>
-	ReadOnly Property IsParentOnScheduleView As Boolean Implements IActivityClientViewModel.IsChildOnScheduleView
+	ReadOnly Property IsParentOnScheduleView As Boolean Implements IActivityClientViewModel.IsChildOnScheduleView, IActivityClientViewModel.IsParentOnScheduleView
 		Get
 			' The interface member is IsChildOnScheduleView, which this class exposes as
 			' IsParentOnScheduleView. It reads the root's value and falls back to False, after the
@@ -1083,7 +1077,7 @@ Partial Public Class PupilActivityViewModelCollection : Inherits ListBaseViewMod
 	''' We do not use IsChildOnScheduleView for this call,as that is only not false when the parent is actually in the Planner. Planner mode hmainly deals with
 	''' lesson scheduling (main or related child lessons).
 	''' </remarks>
-	ReadOnly Property IsParentOnDiaryView As Boolean Implements IActivityClientViewModel.IsChildOnDiaryView
+	ReadOnly Property IsParentOnDiaryView As Boolean Implements IActivityClientViewModel.IsChildOnDiaryView, IActivityClientViewModel.IsParentOnDiaryView
 		Get
 			' This reads the root's IsChildOnDiaryView, with the same False fallback on a missing
 			' or mismatched root. It is a separate member from IsParentOnScheduleView.
@@ -1104,7 +1098,7 @@ Partial Public Class PupilActivityViewModelCollection : Inherits ListBaseViewMod
 	''' <value></value>
 	''' <returns></returns>
 	''' <remarks></remarks>
-	ReadOnly Property IsOnScheduleView As Boolean
+	ReadOnly Property IsOnScheduleView As Boolean Implements IActivityClientViewModel.IsOnScheduleView
 		Get
 			' This is a constant False that never consults the root. IsParentOnScheduleView is the
 			' member that reads the root's state.
@@ -1118,7 +1112,7 @@ Partial Public Class PupilActivityViewModelCollection : Inherits ListBaseViewMod
 	''' <value></value>
 	''' <returns></returns>
 	''' <remarks></remarks>
-	ReadOnly Property IsOnDiaryView As Boolean
+	ReadOnly Property IsOnDiaryView As Boolean Implements IActivityClientViewModel.IsOnDiaryView
 		Get
 			' This is a constant False that never consults the root. IsParentOnDiaryView is the
 			' member that reads the root's state.
@@ -1140,16 +1134,9 @@ Partial Public Class PupilActivityViewModelCollection : Inherits ListBaseViewMod
 
 	Private m_ShowRegister As Boolean
 
-	Private m_ShowActivityGrid As Boolean
 
 	Private m_ShowFinanceInGrid As Boolean
-	Private m_ShowDebtorContactNameInGrid As Boolean
-	Private m_ShowPupilDetailsInGrid As Boolean
-	Private m_ShowTeacherDetailsInGrid As Boolean
 	Private m_ShowVenueInGrid As Boolean
-	Private m_ShowActivityTypeInGrid As Boolean
-	Private m_ShowActivityDscInGrid As Boolean
-	Private m_ShowStatusInGrid As Boolean
 
 
 
@@ -1158,9 +1145,6 @@ Partial Public Class PupilActivityViewModelCollection : Inherits ListBaseViewMod
 
 #Region "-> Optional child list Control Display"
 
-	Private m_ShowDebtor As Boolean
-	Private m_ShowFinance As Boolean
-	Private m_ShowBooker As Boolean
 	Private m_ShowPupil As Boolean
 	Private m_ShowTeacher As Boolean
 
@@ -1175,7 +1159,6 @@ Partial Public Class PupilActivityViewModelCollection : Inherits ListBaseViewMod
 
 	Private m_CurrentExportRecord As Integer
 
-	Private m_Filter As String
 
 	Private m_ExtractTables As ObjectModel.ObservableCollection(Of ExtractTable)
 

@@ -4,7 +4,7 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Core.DataEnums
 Imports Tortenix.Xperios.Core.TortenixCoreEnums
 
-Partial Public Class PupilActivityViewModelCollectionBase
+Partial Public Class PupilActivityViewModelCollection
     Inherits ListBaseViewModelCollection(Of IPupilActivityViewModel)
     Implements IPupilActivityViewModelCollection,
                IActivityClientViewModel,

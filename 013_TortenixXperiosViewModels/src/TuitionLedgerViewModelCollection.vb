@@ -3,13 +3,12 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Utilities
 
-Partial Public Class TuitionLedgerViewModelCollection
-    Inherits Tortenix.Xperios.Core.ListBaseViewModelCollection(Of IPupilActivityViewModel)
+Partial Public Class PupilActivityViewModelCollection
+    Inherits ListBaseViewModelCollection(Of IPupilActivityViewModel)
     Implements IPupilActivityViewModelCollection
-    Implements Tortenix.Xperios.Core.IActivityClientViewModel
-    Implements Tortenix.Xperios.ViewModels.IExcelViewModel
+    Implements IActivityClientViewModel
+    Implements IExcelViewModel
 
-    Private m_CommonTaskViewModel As TaskViewModel
 
 
     Private Sub ChangeVenue()

@@ -3,7 +3,7 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Core.Extensions
 Imports Tortenix.Xperios.Models
 
-Partial Public Class ViewModel_Pupil_Activity_Collection
+Partial Public Class PupilActivityViewModelCollection
   Inherits ListBaseViewModelCollection(Of IPupilActivityViewModel)
   Implements IPupilActivityViewModelCollection
   Implements IActivityClientViewModel
@@ -36,7 +36,6 @@ Partial Public Class ViewModel_Pupil_Activity_Collection
     End Get
   End Property
 
-  Private m_OnPupilActivityListTab As Boolean
   ''' <summary>
   ''' Only a real change raises PropertyChanged, and the same rule holds for every flag below.
   ''' </summary>
@@ -51,7 +50,6 @@ Partial Public Class ViewModel_Pupil_Activity_Collection
     End Set
   End Property
 
-  Private m_ShowRegister As Boolean
   Property ShowRegister As Boolean
     Get
       Return m_ShowRegister
@@ -66,7 +64,6 @@ Partial Public Class ViewModel_Pupil_Activity_Collection
     End Set
   End Property
 
-  Private m_ShowActivityGrid As Boolean
   Property ShowActivityGrid As Boolean
     Get
       Return m_ShowActivityGrid
@@ -85,13 +82,13 @@ Partial Public Class ViewModel_Pupil_Activity_Collection
   ''' <summary>
   ''' Adding a pupil is always available, whatever the mode.
   ''' </summary>
-  ReadOnly Property ShowAddPupil As Boolean
+  ReadOnly Property ShowAddPupil As Boolean Implements IPupilActivityViewModelCollection.ShowAddPupil
     Get
       Return True
     End Get
   End Property
 
-  ReadOnly Property ShowEditDetail As Boolean
+  ReadOnly Property ShowEditDetail As Boolean Implements IPupilActivityViewModelCollection.ShowEditDetail
     Get
       ' Edit detail shows only in EditDetail mode, and the same mode enum drives the tab,
       ' tooltip and drag rules.
@@ -99,8 +96,7 @@ Partial Public Class ViewModel_Pupil_Activity_Collection
     End Get
   End Property
 
-  Private m_ShowFinanceInGrid As Boolean
-  Public Property ShowFinanceInGrid As Boolean
+  Public Property ShowFinanceInGrid As Boolean Implements IPupilActivityViewModelCollection.ShowFinanceInGrid
     Get
       Return m_ShowFinanceInGrid
     End Get
@@ -111,8 +107,7 @@ Partial Public Class ViewModel_Pupil_Activity_Collection
     End Set
   End Property
 
-  Private m_ShowDebtorContactNameInGrid As Boolean
-  Public Property ShowDebtorContactNameInGrid As Boolean
+  Public Property ShowDebtorContactNameInGrid As Boolean Implements IPupilActivityViewModelCollection.ShowDebtorContactNameInGrid
     Get
       Return m_ShowDebtorContactNameInGrid
     End Get
@@ -123,8 +118,7 @@ Partial Public Class ViewModel_Pupil_Activity_Collection
     End Set
   End Property
 
-  Private m_ShowPupilDetailsInGrid As Boolean
-  Public Property ShowPupilDetailsInGrid As Boolean
+  Public Property ShowPupilDetailsInGrid As Boolean Implements IPupilActivityViewModelCollection.ShowPupilDetailsInGrid
     Get
       Return m_ShowPupilDetailsInGrid
     End Get
@@ -135,7 +129,7 @@ Partial Public Class ViewModel_Pupil_Activity_Collection
     End Set
   End Property
 
-  Public ReadOnly Property ShowAcademicYearInGrid As Boolean
+  Public ReadOnly Property ShowAcademicYearInGrid As Boolean Implements IPupilActivityViewModelCollection.ShowAcademicYearInGrid
     Get
       ' The column shows only when the academic year filter is offered but not applied. This
       ' property has no setter, so bindings see a change to either input only if
@@ -144,8 +138,7 @@ Partial Public Class ViewModel_Pupil_Activity_Collection
     End Get
   End Property
 
-  Private m_ShowTeacherDetailsInGrid As Boolean
-  Public Property ShowTeacherDetailsInGrid As Boolean
+  Public Property ShowTeacherDetailsInGrid As Boolean Implements IPupilActivityViewModelCollection.ShowTeacherDetailsInGrid
     Get
       Return m_ShowTeacherDetailsInGrid
     End Get
@@ -156,8 +149,7 @@ Partial Public Class ViewModel_Pupil_Activity_Collection
     End Set
   End Property
 
-  Private m_ShowVenueInGrid As Boolean
-  Public Property ShowVenueInGrid As Boolean
+  Public Property ShowVenueInGrid As Boolean Implements IPupilActivityViewModelCollection.ShowVenueInGrid
     Get
       Return m_ShowVenueInGrid
     End Get
@@ -168,8 +160,7 @@ Partial Public Class ViewModel_Pupil_Activity_Collection
     End Set
   End Property
 
-  Private m_ShowActivityTypeInGrid As Boolean
-  Public Property ShowActivityTypeInGrid As Boolean
+  Public Property ShowActivityTypeInGrid As Boolean Implements IPupilActivityViewModelCollection.ShowActivityTypeInGrid
     Get
       Return m_ShowActivityTypeInGrid
     End Get
@@ -180,8 +171,7 @@ Partial Public Class ViewModel_Pupil_Activity_Collection
     End Set
   End Property
 
-  Private m_ShowActivityDscInGrid As Boolean
-  Public Property ShowActivityDscInGrid As Boolean
+  Public Property ShowActivityDscInGrid As Boolean Implements IPupilActivityViewModelCollection.ShowActivityDscInGrid
     Get
       Return m_ShowActivityDscInGrid
     End Get
@@ -192,8 +182,7 @@ Partial Public Class ViewModel_Pupil_Activity_Collection
     End Set
   End Property
 
-  Private m_ShowStatusInGrid As Boolean
-  Public Property ShowStatusInGrid As Boolean
+  Public Property ShowStatusInGrid As Boolean Implements IPupilActivityViewModelCollection.ShowStatusInGrid
     Get
       Return m_ShowStatusInGrid
     End Get
@@ -204,8 +193,7 @@ Partial Public Class ViewModel_Pupil_Activity_Collection
     End Set
   End Property
 
-  Private m_ShowDebtor As Boolean
-  Public Property ShowDebtor As Boolean
+  Public Property ShowDebtor As Boolean Implements IPupilActivityViewModelCollection.ShowDebtor
     Get
       Return m_ShowDebtor
     End Get
@@ -216,7 +204,6 @@ Partial Public Class ViewModel_Pupil_Activity_Collection
     End Set
   End Property
 
-  Private m_ShowFinance As Boolean
   Public Property ShowFinance As Boolean
     Get
       Return m_ShowFinance
@@ -228,8 +215,7 @@ Partial Public Class ViewModel_Pupil_Activity_Collection
     End Set
   End Property
 
-  Private m_ShowBooker As Boolean
-  Public Property ShowBooker As Boolean
+  Public Property ShowBooker As Boolean Implements IPupilActivityViewModelCollection.ShowBooker
     Get
       Return m_ShowBooker
     End Get
@@ -240,8 +226,7 @@ Partial Public Class ViewModel_Pupil_Activity_Collection
     End Set
   End Property
 
-  Private m_ShowPupil As Boolean
-  Public Property ShowPupil As Boolean
+  Public Property ShowPupil As Boolean Implements IPupilActivityViewModelCollection.ShowPupil
     Get
       Return m_ShowPupil
     End Get
@@ -252,7 +237,7 @@ Partial Public Class ViewModel_Pupil_Activity_Collection
     End Set
   End Property
 
-  Public ReadOnly Property ShowDepositColumns As Boolean
+  Public ReadOnly Property ShowDepositColumns As Boolean Implements IPupilActivityViewModelCollection.ShowDepositColumns
     Get
       ' The type check is exact. A subclass of EventViewModel takes the first branch and always
       ' shows the deposit columns. RootViewModel must be set before this is read.
@@ -260,8 +245,7 @@ Partial Public Class ViewModel_Pupil_Activity_Collection
     End Get
   End Property
 
-  Private m_ShowTeacher As Boolean
-  Public Property ShowTeacher As Boolean
+  Public Property ShowTeacher As Boolean Implements IPupilActivityViewModelCollection.ShowTeacher
     Get
       Return m_ShowTeacher
     End Get
@@ -495,8 +479,7 @@ Partial Public Class ViewModel_Pupil_Activity_Collection
     End Get
   End Property
 
-  Private m_DataGridUID As String
-  Property DataGridUID As String ' Excel Field
+  Property DataGridUID As String Implements IExcelViewModel.DataGridUID ' Excel Field
     Get
       Return m_DataGridUID
     End Get
@@ -507,12 +490,11 @@ Partial Public Class ViewModel_Pupil_Activity_Collection
     End Set
   End Property
 
-  Private m_CurrentExportRecord As Integer
   ''' <summary>
   ''' Only a change in the record number raises PropertyChanged. Setting the same number again
   ''' sends no notification.
   ''' </summary>
-  Property CurrentExportRecord As Integer
+  Property CurrentExportRecord As Integer Implements IExcelViewModel.CurrentExportRecord
     Get
       Return m_CurrentExportRecord
     End Get
@@ -607,14 +589,13 @@ Partial Public Class ViewModel_Pupil_Activity_Collection
   ''' Overridable so derived collections can start with a different filter. The base accepts
   ''' everything.
   ''' </summary>
-  Public Overridable ReadOnly Property DefaultFilter As String
+  Public Overridable ReadOnly Property DefaultFilter As String Implements IPupilActivityViewModelCollection.DefaultFilter
     Get
       Return "*"
     End Get
   End Property
 
-  Private m_Filter As String
-  Property Filter As String ' Customisable Field
+  Property Filter As String Implements IPupilActivityViewModelCollection.Filter ' Customisable Field
     Get
       Return m_Filter
     End Get

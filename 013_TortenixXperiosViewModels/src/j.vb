@@ -1,7 +1,7 @@
 Imports System.Collections.ObjectModel
 Imports System.Reflection
 
-Partial Public Class j
+Partial Public Class PupilActivityViewModelCollection
     Inherits ListBaseViewModelCollection(Of IPupilActivityViewModel)
     Implements IPupilActivityViewModelCollection,
     IActivityClientViewModel,
@@ -31,7 +31,6 @@ Partial Public Class j
     Private m_ShowFinance As Boolean = True
     Private m_ShowBooker As Boolean = True
     Private m_Filter As String = DefaultFilter
-    Private m_ExtractTables As ObservableCollection(Of ExtractTable)
 
     Function DefinePupilActivityMenuToolBar(ByVal ServiceTypeCategorySet As Models.ServiceTypeModel.ServiceTypeCategorySetEnum, IncludeCommunications As Boolean) As List(Of ToolBarItem)
         ' The list is cleared first so repeated calls rebuild the toolbar instead of appending

@@ -4,7 +4,7 @@ Imports Tortenix.Galsania.DataProxy
 Imports Tortenix.Galsania.Core
 Imports Tortenix.Galsania.Models
 Imports System.ComponentModel
-Namespace Global.Tortenix.Galsania.ViewModels
+Namespace Global.Tortenix.Xperios.ViewModels
 #Disable Warning
 Partial Public Class ActivityPlanViewModel
     Inherits ListModifyItemBaseViewModel

@@ -7,7 +7,7 @@ Imports Tortenix.Galsania.Models
 Imports Tortenix.Galsania.Shared.DataProxy
 Imports Tortenix.Galsania.Shared.ViewModels
 
-Namespace Global.Tortenix.Galsania.ViewModels
+Namespace Global.Tortenix.Xperios.ViewModels
 
     ''' <summary>
     ''' View model for one audition applicant. When an ItemModel is loaded, field values come from
@@ -60,78 +60,8 @@ Namespace Global.Tortenix.Galsania.ViewModels
             End Get
         End Property
 
-        Public Overrides ReadOnly Property Tags_ToolTip As String
-            Get
-                Dim templatetooltip As String = UserDefinedToolTip("Tags")
 
-                ' The "" comparison also catches Nothing, so callers always get String.Empty
-                ' rather than Nothing.
-                If templatetooltip = "" Then
-                    Return String.Empty
-                Else
-                    Return templatetooltip
-                End If
-            End Get
-        End Property
 
-        Public Overrides Property VATCode As Guid?
-            Get
-                ' In design mode a fixed value is returned, so the designer never reaches the
-                ' model or the lookup.
-                If Bootstrapper.IsDesignMode Then
-                    Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-                End If
-                ' A loaded ItemModel always wins. If its VATCode is Nothing, Nothing is returned
-                ' and the lookup value is not consulted.
-                If ItemModel IsNot Nothing Then
-                    If ItemModel.VATCode IsNot Nothing Then
-                        Return ItemModel.VATCode
-                    Else
-                        Return Nothing
-                    End If
-                End If
-                If LKAuditionApplicantViewModel IsNot Nothing Then
-                    Return LKAuditionApplicantViewModel.GetValue(Of Guid?) _
-                    ("VATCode")
-                End If
-                Return Nothing
-            End Get
-            Set(value As Guid?)
-                ' Without a loaded ItemModel the assignment is dropped. Rows backed only by the
-                ' lookup view model cannot be edited through this property.
-                If ItemModel IsNot Nothing Then
-                    Dim OldValue As Guid? = ItemModel.VATCode
-                    ' OldValue is read before ChangePropertyValue overwrites the model, so
-                    ' PropertyModified receives the value from before the edit.
-                    If ChangePropertyValue(ItemModel.VATCode, value, "VATCode") Then
-                        RaisePropertyChanged("VATCode")
-                        RaisePropertyChanged("VATCode_Visible")
-                        RaisePropertyChanged("VATCode_VATCodeLK")
-                    End If
-                    ' These steps run even when ChangePropertyValue reports no change, so
-                    ' assigning the same code still marks the model, the row and, when attached,
-                    ' the parent collection as modified.
-                    ItemModel.MarkAsModified()
-                    If Attached Then
-                        ParentCollection.Modified = True
-                    End If
-                    Modified = True
-                    PropertyModified(Of Guid?)(NameOf(VATCode), OldValue, True)
-                End If
-            End Set
-        End Property
-
-        Public Overrides ReadOnly Property VATCode_Label As String
-            Get
-                Dim labeldsc As String = ""
-                ' A user-defined label takes precedence. Otherwise the language string for the key
-                ' is used, with the second argument as its default text.
-                If UserGetLabelDsc("VATCode", labeldsc) = False Then
-                    labeldsc = GalsaniaLanguage.GetLanguageString("VATCode", "VATCode")
-                End If
-                Return labeldsc
-            End Get
-        End Property
 
         Public Overrides Property VATCode_IsChecked As Boolean
             Get
@@ -158,45 +88,7 @@ Namespace Global.Tortenix.Galsania.ViewModels
             End Set
         End Property
 
-        Public Overrides ReadOnly Property VATCode_Visible As Boolean
-            Get
-                Select Case UserCodeCheckVisibility("VATCode")
-                    Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                        Return False
 
-                    Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                        Return True
-
-                    Case TortenixCoreEnums.CheckVisibilityEnum.VisibleIfNotDefault
-                        If ViewMode = TortenixCoreEnums.ViewModeEnum.SimpleCollectionView Then
-                            If VATCode Is Nothing Then
-                                Return False
-
-                            Else
-                                Return True
-                            End If
-                        Else
-                            Return True
-                        End If
-
-
-                    Case Else
-                        Return False
-                End Select
-            End Get
-        End Property
-
-        Public Overrides ReadOnly Property VATCode_ToolTip As String
-            Get
-                Dim templatetooltip As String = UserDefinedToolTip("VATCode")
-
-                If templatetooltip = "" Then
-                    Return String.Empty
-                Else
-                    Return templatetooltip
-                End If
-            End Get
-        End Property
         Public ReadOnly Property VATRate_Formatted As String
             Get
                 Dim labeldsc As String = ""
@@ -209,49 +101,7 @@ Namespace Global.Tortenix.Galsania.ViewModels
             End Get
         End Property
 
-        Public Overrides Property VATRate As Single
-            Get
 
-                If Bootstrapper.IsDesignMode Then
-                    Return 1
-                End If
-                If ItemModel IsNot Nothing Then
-                    Return ItemModel.VATRate
-                End If
-                If LKAuditionApplicantViewModel IsNot Nothing Then
-                    Return LKAuditionApplicantViewModel.GetValue(Of Single) _
-                    ("VATRate")
-                End If
-                ' For a Single, Nothing becomes 0, so a row with neither a model nor a lookup
-                ' reports a rate of 0.
-                Return Nothing
-            End Get
-            Set(value As Single)
-                If ItemModel IsNot Nothing Then
-                    Dim OldValue As Single = ItemModel.VATRate
-                    If ChangePropertyValue(ItemModel.VATRate, value, "VATRate") Then
-                        RaisePropertyChanged("VATRate")
-                        RaisePropertyChanged("VATRate_Formatted")
-                    End If
-                    ItemModel.MarkAsModified()
-                    If Attached Then
-                        ParentCollection.Modified = True
-                    End If
-                    Modified = True
-                    PropertyModified(Of Single)(NameOf(VATRate), OldValue, True)
-                End If
-            End Set
-        End Property
-
-        Public Overrides ReadOnly Property VATRate_Label As String
-            Get
-                Dim labeldsc As String = ""
-                If UserGetLabelDsc("VATRate", labeldsc) = False Then
-                    labeldsc = GalsaniaLanguage.GetLanguageString("VATRate", "VATRate")
-                End If
-                Return labeldsc
-            End Get
-        End Property
 
         Public Overrides ReadOnly Property VATRate_Visible As Boolean
             Get
@@ -284,17 +134,6 @@ Namespace Global.Tortenix.Galsania.ViewModels
             End Get
         End Property
 
-        Public Overrides ReadOnly Property VATRate_ToolTip As String
-            Get
-                Dim templatetooltip As String = UserDefinedToolTip("VATRate")
-
-                If templatetooltip = "" Then
-                    Return String.Empty
-                Else
-                    Return templatetooltip
-                End If
-            End Get
-        End Property
         Public ReadOnly Property VATValue_Formatted As String
             Get
                 Dim labeldsc As String = ""
@@ -392,53 +231,12 @@ Namespace Global.Tortenix.Galsania.ViewModels
             End Get
         End Property
 
-        ''' <summary>
-        ''' Get or set the collection of Other Items
-        ''' </summary>
-        ''' <returns></returns>
-        Public Property AuditionApplicantItemViewModelCollection As AuditionApplicantItemViewModelCollection
-
-        Public Property CurrentAuditionApplicantItemViewModel As AuditionApplicantItemViewModel
-            Get
-                Return AuditionApplicantItemViewModelCollection.CurrentListViewModel
-
-            End Get
-            Set(value As AuditionApplicantItemViewModel)
-                ' The property name is passed as empty, and this property's own change is raised
-                ' explicitly instead.
-                If ChangePropertyValue(AuditionApplicantItemViewModelCollection.CurrentListViewModel, value, "") Then
-                    RaisePropertyChanged("CurrentAuditionApplicantItemViewModel")
-                End If
-            End Set
-        End Property
 
 
-        ''' <summary>
-        ''' Get or set the collection of Other Items
-        ''' </summary>
-        ''' <returns></returns>
-        Public Property AuditionApplicantTimeSlotViewModelCollection As AuditionApplicantTimeSlotViewModelCollection
-
-        Public Property CurrentAuditionApplicantTimeSlotViewModel As AuditionApplicantTimeSlotViewModel
-            Get
-                Return AuditionApplicantTimeSlotViewModelCollection.CurrentListViewModel
-
-            End Get
-            Set(value As AuditionApplicantTimeSlotViewModel)
-                If ChangePropertyValue(AuditionApplicantTimeSlotViewModelCollection.CurrentListViewModel, value, "") Then
-                    RaisePropertyChanged("CurrentAuditionApplicantTimeSlotViewModel")
-                End If
-            End Set
-        End Property
 
 
-        Public ReadOnly Property LKAuditionApplicantViewModel As LKAuditionApplicantViewModel
-            Get
-                ' DirectCast throws InvalidCastException if LKViewModel holds any other type;
-                ' Nothing passes through as Nothing.
-                Return DirectCast(LKViewModel, LKAuditionApplicantViewModel)
-            End Get
-        End Property
+
+
 
         Public Sub New(ParentCollection As AuditionApplicantViewModelCollection, Attach As Boolean, ItemModel As IBaseModel, _
       Optional LKViewModel As ILKBaseViewModel = Nothing, Optional ComplexViewModel As Boolean = True)
@@ -466,140 +264,20 @@ Namespace Global.Tortenix.Galsania.ViewModels
 
         End Sub
 
-        Public Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
-            ' This reloads on every call; nothing here skips a load that has already been done.
-            Return Await GetItemAsync()
-        End Function
-
-        Public Overrides Async Function GetItemAsync(Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
-            Dim serverRC As ServerReplyContext
-
-            ' The reply returned is the base load's; the linked tables result is not merged into
-            ' it.
-            serverRC = Await MyBase.GetItemAsync(IncludeDependantsMask)
-            ' Call GetLinkedTablesAsync to load the dependant list items
-            Await GetLinkedTablesAsync()
-            Return serverRC
-
-        End Function
-
-        Public Overrides Async Function GetItemAsync(ID As Guid, Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
-            Dim serverRC As ServerReplyContext
-
-            ' The item is loaded by ID first, and the linked tables are loaded after it.
-            serverRC = Await MyBase.GetItemAsync(ID, IncludeDependantsMask)
-
-            ' Call GetLinkedTablesAsync to load the dependant list items
-            Await GetLinkedTablesAsync()
-            Return serverRC
-        End Function
-
-        Protected Friend Async Function GetLinkedTablesAsync() As Task(Of ServerReplyContext)
-            Dim serverRC As ServerReplyContext
-
-            serverRC = New ServerReplyContext
-            serverRC.Success = True
-
-            Return serverRC
-        End Function
 
 
-        ''' <summary>
-        ''' Load the Linked flatform tables  into their view model lists
-        ''' This function needs to be overriden in the child viewmodels to 
-        ''' the specific load requirments of the tables child requirement
-        ''' </summary>
-        ''' <returns>ServerReplyConext</returns>
-        Protected Overrides Async Function LoadLinkedTablesAsync() As Task(Of ServerReplyContext)
-
-            Return ServerReplyContext.ReplyReturn(True)
-
-        End Function
 
 
-        Public Function AddAuditionApplicantItem() As AuditionApplicantItemViewModel
-            Dim auditionapplicantitemmodel As AuditionApplicantItemModel
-
-            ' ItemModel must be loaded. The new item model is added to it first, and the view
-            ' model built for it attaches itself to the item collection.
-            auditionapplicantitemmodel = ItemModel.AddAuditionApplicantItem
-            Dim auditionapplicantitemviewmodel = New AuditionApplicantItemViewModel(Me.AuditionApplicantItemViewModelCollection, True, auditionapplicantitemmodel,, True)
-            Modified = True
-            ' The refresh makes the new item the current record, so
-            ' CurrentAuditionApplicantItemViewModel returns it afterwards.
-            AuditionApplicantItemViewModelCollection.RefreshCollectionList(DataEnums.SetCurrentRecordEnum.SetCurrentRecord)
-            Return auditionapplicantitemviewmodel
-
-        End Function
 
 
-        Public Function AddAuditionApplicantTimeSlot() As AuditionApplicantTimeSlotViewModel
-            Dim auditionapplicantitemmodel As AuditionApplicantTimeSlotModel
-
-            ' As with items, the time slot model is added to ItemModel before its attached view
-            ' model is created.
-            auditionapplicantitemmodel = ItemModel.AddAuditionApplicantTimeSlot
-            Dim auditionapplicantitemviewmodel = New AuditionApplicantTimeSlotViewModel(Me.AuditionApplicantTimeSlotViewModelCollection, True, auditionapplicantitemmodel,, True)
-            Modified = True
-            ' The refresh makes the new time slot the current record.
-            AuditionApplicantTimeSlotViewModelCollection.RefreshCollectionList(DataEnums.SetCurrentRecordEnum.SetCurrentRecord)
-            Return auditionapplicantitemviewmodel
-
-        End Function
 
 
-        ''' <summary>
-        ''' Save the All the modifided records of all the models 
-        ''' </summary>
-        ''' <returns>ServerReplyContext</returns>
-        ''' <remarks>This routine calls the common save rutine that saves the current 
-        ''' view model record along with all the pupil item collections in 
-        ''' dependant view models.
-        ''' Override this routine to do additional things 
-        ''' - for example, resaving the primary table to get updated finance record 
-        ''' fields that can only be update from inside the store proedure after all associated 
-        ''' child records have been saved and the finance calculation has been done.
-        ''' </remarks>
-        Public Overrides Async Function SaveDataAsync() As Task(Of ServerReplyContext)
-            ' The reply from the common save is returned unchanged.
-            Dim serverRC As ServerReplyContext = Await BaseSaveDataAsync()
 
 
-            Return serverRC
-        End Function
-
-        ''' <summary>
-        '''Update the LK Record with the changes of Lookup record from the server
-        ''' </summary>
-        ''' <param name="AuditionApplicantProxy">the model proxy</param>
-        ''' <remarks>Developer Note:
-        ''' This function is implemeted in LK viewmodel it self as the function is 
-        ''' not depandant on viewmodel type</remarks>
-        Public Async Function UpdateLKDataAsync(AuditionApplicantProxy As AuditionApplicantProxy) As Task
-        End Function
-        ''' <summary>
-        '''Initialise the Lookup ViewModel with the specified LK Viewmodel
-        ''' </summary>
-        ''' <remarks>Developer Note:
-        ''' This function is implemeted as part of code geenrator as options needs to be defined here 
-        ''' to specify the type to be used
-        ''' </remarks>
-        Protected Overrides Sub InitLookupViewModel()
-            ' The lookup starts with an empty LKAuditionApplicantModel, so lookup reads have a
-            ' model object to work against before any data is loaded.
-            Dim lkauditionapplicantollection = New LKAuditionApplicantViewModel With {.LKAuditionApplicantModel = New LKAuditionApplicantModel}
-            LKViewModel = lkauditionapplicantollection
-        End Sub
 
 
-        ''' <summary>
-        ''' Loads the lookup list for the view model - to be overriden in child must call the base class function to assign 
-        ''' the main listpview model object
-        ''' </summary>
-        Public Overrides Async Function LoadLookupsAsync() As Task(Of Boolean)
-            ' The base class must run so that the main list lookup is assigned.
-            Return Await MyBase.LoadLookupsAsync
-        End Function
+
+
 
         Private m_Audition_AuditionLK As LKAuditionViewModel
 
@@ -672,196 +350,19 @@ Namespace Global.Tortenix.Galsania.ViewModels
             End Get
         End Property
 
-        <VSEditor("tblAudition", "AuditionDsc", MaxLength:=100)>
-        Public ReadOnly Property Audition_AuditionDsc As String
-            Get
-                If Bootstrapper.IsDesignMode Then
-                    Return "(AuditionDsc Value)"
-                End If
-                Return Audition_AuditionLK?.AuditionDsc
-
-            End Get
-        End Property
-
-        Public ReadOnly Property Audition_AuditionDsc_Label As String
-            Get
-                Dim labeldsc As String = ""
-                If UserGetLabelDsc("Audition_AuditionDsc", labeldsc) = False Then
-                    labeldsc = GalsaniaLanguage.GetLanguageString("AuditionDsc", "Audition")
-                End If
-                Return labeldsc
-            End Get
-        End Property
-
-        Public ReadOnly Property Audition_AuditionDsc_Visible As Boolean
-            Get
-                Select Case UserCodeCheckVisibility("Audition_AuditionDsc")
-                    Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                        Return False
-
-                    Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                        Return True
-
-                    Case TortenixCoreEnums.CheckVisibilityEnum.VisibleIfNotDefault
-                        If ViewMode = TortenixCoreEnums.ViewModeEnum.SimpleCollectionView Then
-                            ' The "" comparison treats a missing lookup, where the description is
-                            ' Nothing, as empty.
-                            If Audition_AuditionDsc = "" Then
-                                Return False
-
-                            Else
-                                Return True
-                            End If
-                        Else
-                            Return True
-                        End If
 
 
-                    Case Else
-                        Return False
-                End Select
-            End Get
-        End Property
-
-        <VSEditor("tblAudition", "AuditionCode", MaxLength:=30)>
-        Public ReadOnly Property Audition_AuditionCode As String
-            Get
-                If Bootstrapper.IsDesignMode Then
-                    Return "(AuditionCode Value)"
-                End If
-                Return Audition_AuditionLK?.AuditionCode
-
-            End Get
-        End Property
-
-        Public ReadOnly Property Audition_AuditionCode_Label As String
-            Get
-                Dim labeldsc As String = ""
-                If UserGetLabelDsc("Audition_AuditionCode", labeldsc) = False Then
-                    labeldsc = GalsaniaLanguage.GetLanguageString("AuditionCode", "Audition Code")
-                End If
-                Return labeldsc
-            End Get
-        End Property
-
-        Public ReadOnly Property Audition_AuditionCode_Visible As Boolean
-            Get
-                Select Case UserCodeCheckVisibility("Audition_AuditionCode")
-                    Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                        Return False
-
-                    Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                        Return True
-
-                    Case TortenixCoreEnums.CheckVisibilityEnum.VisibleIfNotDefault
-                        If ViewMode = TortenixCoreEnums.ViewModeEnum.SimpleCollectionView Then
-                            If Audition_AuditionCode = "" Then
-                                Return False
-
-                            Else
-                                Return True
-                            End If
-                        Else
-                            Return True
-                        End If
 
 
-                    Case Else
-                        Return False
-                End Select
-            End Get
-        End Property
-
-        <VSEditor("tblAudition", "ServiceType")>
-        Public ReadOnly Property Audition_ServiceType As Guid
-            Get
-                If Bootstrapper.IsDesignMode Then
-                    Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-                End If
-                ' Guid is not nullable, so the missing lookup is checked explicitly rather than
-                ' with ?.; in that case the Guid default is returned.
-                If Audition_AuditionLK Is Nothing Then
-                    Return Nothing
-                End If
-
-                Return Audition_AuditionLK.ServiceType
-
-            End Get
-        End Property
-
-        Public ReadOnly Property Audition_ServiceType_Label As String
-            Get
-                Dim labeldsc As String = ""
-                If UserGetLabelDsc("Audition_ServiceType", labeldsc) = False Then
-                    labeldsc = GalsaniaLanguage.GetLanguageString("ServiceType", "Service Type")
-                End If
-                Return labeldsc
-            End Get
-        End Property
-
-        Public ReadOnly Property Audition_ServiceType_Visible As Boolean
-            Get
-                Select Case UserCodeCheckVisibility("Audition_ServiceType")
-                    Case TortenixCoreEnums.CheckVisibilityEnum.Hidden
-                        Return False
-
-                    Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                        Return True
-
-                    Case TortenixCoreEnums.CheckVisibilityEnum.VisibleIfNotDefault
-                        ' Unlike the other fields, VisibleIfNotDefault never hides the service
-                        ' type, in either view mode.
-                        If ViewMode = TortenixCoreEnums.ViewModeEnum.SimpleCollectionView Then
-                            Return True
-
-                        Else
-                            Return True
-                        End If
 
 
-                    Case Else
-                        Return False
-                End Select
-            End Get
-        End Property
 
-        <VSEditor("tblAudition", "StartDate")>
-        Public ReadOnly Property Audition_StartDate As Date
-            Get
-                If Bootstrapper.IsDesignMode Then
-                    Return CDate("01-Jan-2000")
-                End If
-                Return Audition_AuditionLK?.StartDate
 
-            End Get
-        End Property
 
-        Public ReadOnly Property Audition_StartDate_Formatted As String
-            Get
-                Dim labeldsc As String = ""
-                If UserGetFormattedValue("Audition_StartDate", labeldsc) = False Then
-                    ' The month abbreviation comes from the UI culture, not the formatting
-                    ' culture. The output is a two-digit day, the abbreviated month name and a
-                    ' two-digit year, joined by hyphens.
-                    labeldsc = String.Format(System.Threading.Thread.CurrentThread.CurrentUICulture, "{0:dd-MMM-yy}", Audition_StartDate)
-                End If
-                Return labeldsc
-            End Get
-        End Property
 
-        Public ReadOnly Property Audition_StartDate_Label As String
-            Get
-                Dim labeldsc As String = ""
-                If UserGetLabelDsc("Audition_StartDate", labeldsc) = False Then
-                    labeldsc = GalsaniaLanguage.GetLanguageString("StartDate", "Start Date")
-                End If
-                Return labeldsc
-            End Get
-        End Property
 
-        Public Property m_AuditionDetails_Expanded As Boolean = False
 
-        Public AuditionItemsLoaded As Boolean = False
+
 
     End Class
 

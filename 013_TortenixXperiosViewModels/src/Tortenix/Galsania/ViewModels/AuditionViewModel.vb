@@ -3,7 +3,7 @@ Imports System.Text.RegularExpressions
 Imports Tortenix.Galsania.Core
 Imports Tortenix.Galsania.Models
 
-Namespace Global.Tortenix.Galsania.ViewModels
+Namespace Global.Tortenix.Xperios.ViewModels
 Partial Public Class AuditionViewModel
     Inherits RecordCardBaseViewModel(Of AuditionModel)
     Implements IPupilActivityParentViewModel
@@ -54,14 +54,14 @@ Partial Public Class AuditionViewModel
         MyBase.DefineMenuToolBar()
 
         ToolBarItems.Add(New ToolBarItem With {.ToolBarItemKey = "Sep2", .ToolBarItemType = ToolBarItem.ToolBarItemTypeEnum.Separator})
-        ToolBarItems.Add(New ToolBarItem With {.ToolBarItemKey = "AddItem", .ToolBarToolTip = GalsaniaLanguage.GetLanguageString(Of String)("AddItem", "Add Audition Item"), .ButtonPath = "ItemAdd", .ToolBarItemVisibleAction = Function() ShowToolBarTool("AddItem")})
-        ToolBarItems.Add(New ToolBarItem With {.ToolBarItemKey = "RemoveItem", .ToolBarToolTip = GalsaniaLanguage.GetLanguageString(Of String)("RemoveItem", "Remove Audition Item"), .ButtonPath = "ItemDelete", .ToolBarItemVisibleAction = Function() ShowToolBarTool("RemoveItem")})
-        ToolBarItems.Add(New ToolBarItem With {.ToolBarItemKey = "MoveUp", .ToolBarToolTip = GalsaniaLanguage.GetLanguageString(Of String)("MoveUp", "Move Item Position Up"), .ButtonPath = "UpArrow", .ToolBarItemVisibleAction = Function() ShowToolBarTool("MoveUp")})
-        ToolBarItems.Add(New ToolBarItem With {.ToolBarItemKey = "MoveDown", .ToolBarToolTip = GalsaniaLanguage.GetLanguageString(Of String)("MoveDown", "Move Item Position Down"), .ButtonPath = "DownArrow", .ToolBarItemVisibleAction = Function() ShowToolBarTool("MoveDown")})
+        ToolBarItems.Add(New ToolBarItem With {.ToolBarItemKey = "AddItem", .ToolBarToolTip = GalsaniaLanguage.GetLanguageString("AddItem", "Add Audition Item"), .ButtonPath = "ItemAdd", .ToolBarItemVisibleAction = Function() ShowToolBarTool("AddItem")})
+        ToolBarItems.Add(New ToolBarItem With {.ToolBarItemKey = "RemoveItem", .ToolBarToolTip = GalsaniaLanguage.GetLanguageString("RemoveItem", "Remove Audition Item"), .ButtonPath = "ItemDelete", .ToolBarItemVisibleAction = Function() ShowToolBarTool("RemoveItem")})
+        ToolBarItems.Add(New ToolBarItem With {.ToolBarItemKey = "MoveUp", .ToolBarToolTip = GalsaniaLanguage.GetLanguageString("MoveUp", "Move Item Position Up"), .ButtonPath = "UpArrow", .ToolBarItemVisibleAction = Function() ShowToolBarTool("MoveUp")})
+        ToolBarItems.Add(New ToolBarItem With {.ToolBarItemKey = "MoveDown", .ToolBarToolTip = GalsaniaLanguage.GetLanguageString("MoveDown", "Move Item Position Down"), .ButtonPath = "DownArrow", .ToolBarItemVisibleAction = Function() ShowToolBarTool("MoveDown")})
 
         ToolBarItems.Add(New ToolBarItem With {.ToolBarItemKey = "Sep3", .ToolBarItemType = ToolBarItem.ToolBarItemTypeEnum.Separator})
-        ToolBarItems.Add(New ToolBarItem With {.ToolBarItemKey = "AddTimeSlot", .ToolBarToolTip = GalsaniaLanguage.GetLanguageString(Of String)("AddTimeSlot_ToolTip", "Add Time Slot"), .ButtonPath = "AddTimeSlot", .ToolBarItemVisibleAction = Function() ShowToolBarTool("AddTimeSlot")})
-        ToolBarItems.Add(New ToolBarItem With {.ToolBarItemKey = "RemoveTimeSlot", .ToolBarToolTip = GalsaniaLanguage.GetLanguageString(Of String)("RemoveTimeSlot_ToolTip", "Remove Time Slot"), .ButtonPath = "RemoveTimeSlot", .ToolBarItemVisibleAction = Function() ShowToolBarTool("RemoveTimeSlot")})
+        ToolBarItems.Add(New ToolBarItem With {.ToolBarItemKey = "AddTimeSlot", .ToolBarToolTip = GalsaniaLanguage.GetLanguageString("AddTimeSlot_ToolTip", "Add Time Slot"), .ButtonPath = "AddTimeSlot", .ToolBarItemVisibleAction = Function() ShowToolBarTool("AddTimeSlot")})
+        ToolBarItems.Add(New ToolBarItem With {.ToolBarItemKey = "RemoveTimeSlot", .ToolBarToolTip = GalsaniaLanguage.GetLanguageString("RemoveTimeSlot_ToolTip", "Remove Time Slot"), .ButtonPath = "RemoveTimeSlot", .ToolBarItemVisibleAction = Function() ShowToolBarTool("RemoveTimeSlot")})
 
         ' Applicant and ledger buttons are merged after this card's own buttons.
         MergeToolbars(ToolBarItems, AuditionApplicantViewModelCollection.DefinePupilActivityMenuToolBar(ServiceTypeModel.ServiceTypeCategorySetEnum.AuditionApplicant, True))

@@ -4,7 +4,7 @@ Imports Tortenix.Galsania.Client
 Imports Tortenix.Galsania.Core
 Imports Tortenix.Galsania.Models
 
-Namespace Global.Tortenix.Galsania.ViewModels
+Namespace Global.Tortenix.Xperios.ViewModels
 Partial Public Class BookingLineViewModel
 	Inherits ListModifyItemBaseViewModel
 

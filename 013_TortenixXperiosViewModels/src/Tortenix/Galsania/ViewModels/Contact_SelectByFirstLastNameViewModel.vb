@@ -5,7 +5,7 @@ Imports Tortenix.Core.ViewModels
 Imports Tortenix.Core.ViewModels.TortenixCoreEnums
 Imports Tortenix.Galsania.Shared.ViewModels
 
-Namespace Global.Tortenix.Galsania.ViewModels
+Namespace Global.Tortenix.Xperios.ViewModels
 ''' <summary>
 ''' One row of a first-name/last-name contact search. Each field has a value property plus _Label,
 ''' _Visible and _ToolTip companions. Setters push edits into ItemModel and flag the row and, when
@@ -866,7 +866,7 @@ Public Class Contact_SelectByFirstLastNameViewModel
 
 #End Region
 
-    Public ReadOnly Property ParentUpdateableViewModel() As Core.ViewModels.IUpdateableViewModel
+    Public ReadOnly Property ParentUpdateableViewModel() As Tortenix.Core.ViewModels.IUpdateableViewModel
         Get
             ' Returns Nothing when the row has no parent collection, as happens after construction
             ' in design mode.
@@ -877,7 +877,7 @@ Public Class Contact_SelectByFirstLastNameViewModel
             End If
         End Get
     End Property
-    Public ReadOnly Property ParentContainerViewModel() As Core.ViewModels.IContainerViewModel
+    Public ReadOnly Property ParentContainerViewModel() As Tortenix.Core.ViewModels.IContainerViewModel
         Get
             ' Same rule as ParentUpdateableViewModel: Nothing when there is no parent collection.
             If Me.ParentCollection Is Nothing Then

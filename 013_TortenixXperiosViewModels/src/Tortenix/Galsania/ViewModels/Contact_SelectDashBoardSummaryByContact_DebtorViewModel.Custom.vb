@@ -5,7 +5,7 @@ Imports Tortenix.Core.ViewModels
 Imports Tortenix.Galsania.Models
 Imports Tortenix.Galsania.Shared.ViewModels
 
-Namespace Global.Tortenix.Galsania.ViewModels
+Namespace Global.Tortenix.Xperios.ViewModels
 
     Public Class Contact_SelectDashBoardSummaryByContact_DebtorViewModel
         Inherits ListItemBaseViewModel

@@ -2,7 +2,7 @@ Imports Tortenix.Xperios.ViewModels
 Imports System.ComponentModel.DataAnnotations
 Imports Tortenix.Galsania.Core
 
-Namespace Global.Tortenix.Galsania.ViewModels
+Namespace Global.Tortenix.Xperios.ViewModels
 Partial Public Class DiaryViewModel
     Inherits ListModifyItemBaseViewModel
 #Region "Fields"

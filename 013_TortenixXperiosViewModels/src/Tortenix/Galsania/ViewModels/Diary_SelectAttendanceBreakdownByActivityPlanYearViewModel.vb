@@ -9,7 +9,7 @@ Imports Tortenix.Core.ViewModels
 Imports Tortenix.Galsania.Models
 Imports Zendevio.ViewModels
 
-Namespace Global.Tortenix.Galsania.ViewModels
+Namespace Global.Tortenix.Xperios.ViewModels
   Public Class Diary_SelectAttendanceBreakdownByActivityPlanYearViewModelCollection
     Inherits ListBaseViewModelCollection(Of Diary_SelectAttendanceBreakdownByActivityPlanYearViewModel)
 
@@ -61,7 +61,7 @@ Namespace Global.Tortenix.Galsania.ViewModels
 #Region " data access "
 
     Public Async Function GetItemsAsync(ActivityPlanYear As Guid) As Task(Of ServerModelListReplyContext(Of Diary_SelectAttendanceBreakdownByActivityPlanYearModel))
-      Dim ServerReply = Await New Tortenix.Galsania.DataProxy.DiaryProxy(Me.UseMaster, False).SelectAttendanceBreakdownByActivityPlanYearAsync(ActivityPlanYear)
+      Dim ServerReply = Await New Tortenix.Xperios.DataProxy.DiaryProxy(Me.UseMaster, False).SelectAttendanceBreakdownByActivityPlanYearAsync(ActivityPlanYear)
       ' The list is filled before the reply is returned, and the reply is returned even when
       ' Success is False, so callers must check it.
       Await LoadListAsync(ServerReply)
@@ -145,7 +145,7 @@ Namespace Global.Tortenix.Galsania.ViewModels
         Dim DefaultLabelDsc As String = ""
         If UserGetLabelDsc("PupilCount", DefaultLabelDsc) = False Then
           ' This is the fallback used when the user has no label of their own.
-          DefaultLabelDsc = [Shared].ViewModels.GalsaniaLanguage.GetLanguageString("PupilCount", "Pupil Count")
+          DefaultLabelDsc = GalsaniaLanguage.GetLanguageString("PupilCount", "Pupil Count")
         End If
         Return DefaultLabelDsc
       End Get
@@ -236,7 +236,7 @@ Namespace Global.Tortenix.Galsania.ViewModels
       Get
         Dim DefaultLabelDsc As String = ""
         If UserGetLabelDsc("RegisterKeyDsc", DefaultLabelDsc) = False Then
-          DefaultLabelDsc = [Shared].ViewModels.GalsaniaLanguage.GetLanguageString("RegisterKeyDsc", "Register Key")
+          DefaultLabelDsc = GalsaniaLanguage.GetLanguageString("RegisterKeyDsc", "Register Key")
         End If
         Return DefaultLabelDsc
       End Get

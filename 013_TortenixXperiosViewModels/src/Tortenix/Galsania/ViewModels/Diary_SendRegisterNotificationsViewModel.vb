@@ -5,7 +5,7 @@ Imports Tortenix.Core.DataProxy
 Imports Tortenix.Core.ViewModels
 Imports Tortenix.Galsania.Shared.ViewModels
 
-Namespace Global.Tortenix.Galsania.ViewModels
+Namespace Global.Tortenix.Xperios.ViewModels
 
     ''' <summary>
     ''' One row of Diary_SendRegisterNotificationsViewModelCollection, wrapping a
@@ -44,8 +44,8 @@ Namespace Global.Tortenix.Galsania.ViewModels
         ' tblConfiguration.BusinessName
         ' Name on top of diary
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
-        <VSEditor(sTableName:="tblConfiguration",
-                  sFieldName:="BusinessName",
+        <VSEditor("tblConfiguration",
+                  "BusinessName",
                   MaxLength:=128)>
         Public Property BusinessName As String
             Get
@@ -136,8 +136,8 @@ Namespace Global.Tortenix.Galsania.ViewModels
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
         ' tblConfiguration.BusinessTelNo
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
-        <VSEditor(sTableName:="",
-                  sFieldName:="BusinessTelNo",
+        <VSEditor("",
+                  "BusinessTelNo",
                   MaxLength:=30)>
         Public Property BusinessTelNo As String
             Get
@@ -197,8 +197,8 @@ Namespace Global.Tortenix.Galsania.ViewModels
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
         ' tblDiary.ContactID
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
-        <VSEditor(sTableName:="tblDiary",
-                  sFieldName:="ContactID")>
+        <VSEditor("tblDiary",
+                  "ContactID")>
         Public Property ContactID As Guid
             Get
                 If Bootstrapper.IsDesignMode Then
@@ -258,8 +258,8 @@ Namespace Global.Tortenix.Galsania.ViewModels
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
         ' tblDiary.DiaryID
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
-        <VSEditor(sTableName:="tblDiary",
-                  sFieldName:="DiaryID")>
+        <VSEditor("tblDiary",
+                  "DiaryID")>
         Public Property DiaryID As Guid
             Get
                 If Bootstrapper.IsDesignMode Then
@@ -315,8 +315,8 @@ Namespace Global.Tortenix.Galsania.ViewModels
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
         ' tblContact.Email
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
-        <VSEditor(sTableName:="tblContact",
-                  sFieldName:="Email",
+        <VSEditor("tblContact",
+                  "Email",
                   MaxLength:=100)>
         Public Property Email As String
             Get
@@ -376,8 +376,8 @@ Namespace Global.Tortenix.Galsania.ViewModels
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
         ' tblContact.FirstName
         ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
-        <VSEditor(sTableName:="tblContact",
-                  sFieldName:="FirstName",
+        <VSEditor("tblContact",
+                  "FirstName",
                   MaxLength:=30)>
         Public Property FirstName As String
             Get
@@ -437,8 +437,8 @@ Namespace Global.Tortenix.Galsania.ViewModels
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
         ' tblConfiguration.FromEmail
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
-        <VSEditor(sTableName:="",
-                  sFieldName:="FromEmail",
+        <VSEditor("",
+                  "FromEmail",
                   MaxLength:=128)>
         Public Property FromEmail As String
             Get
@@ -498,8 +498,8 @@ Namespace Global.Tortenix.Galsania.ViewModels
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
         ' tblContact.LastName
         ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
-        <VSEditor(sTableName:="tblContact",
-                  sFieldName:="LastName",
+        <VSEditor("tblContact",
+                  "LastName",
                   MaxLength:=30)>
         Public Property LastName As String
             Get
@@ -559,8 +559,8 @@ Namespace Global.Tortenix.Galsania.ViewModels
         ' tblConfiguration.ReplyEmail
         ' Email used by client to reply to client they are not to reply to the original sender 
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
-        <VSEditor(sTableName:="",
-                  sFieldName:="ReplyEmail",
+        <VSEditor("",
+                  "ReplyEmail",
                   MaxLength:=128)>
         Public Property ReplyEmail As String
             Get
@@ -620,8 +620,8 @@ Namespace Global.Tortenix.Galsania.ViewModels
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
         ' tblDiary.SessionNo
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
-        <VSEditor(sTableName:="tblDiary",
-                  sFieldName:="SessionNo")>
+        <VSEditor("tblDiary",
+                  "SessionNo")>
         Public Property SessionNo As Integer
             Get
                 If Bootstrapper.IsDesignMode Then
@@ -696,8 +696,8 @@ Namespace Global.Tortenix.Galsania.ViewModels
             End Get
         End Property
 
-        <VSEditor(sTableName:="tblDiary",
-                  sFieldName:="StartDateTime")>
+        <VSEditor("tblDiary",
+                  "StartDateTime")>
         Public Property StartDateTime As DateTime
             Get
                 If Bootstrapper.IsDesignMode Then
@@ -772,8 +772,8 @@ Namespace Global.Tortenix.Galsania.ViewModels
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
         ' tblDiary.Subject
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
-        <VSEditor(sTableName:="tblDiary",
-                  sFieldName:="Subject",
+        <VSEditor("tblDiary",
+                  "Subject",
                   MaxLength:=250)>
         Public Property Subject As String
             Get

@@ -4,7 +4,7 @@ Imports Tortenix.Xperios.ViewModels
 Imports Tortenix.Galsania.Core
 Imports Tortenix.Galsania.Models
 
-Namespace Global.Tortenix.Galsania.ViewModels
+Namespace Global.Tortenix.Xperios.ViewModels
 Partial Public Class DiscountCodeViewModel
   Inherits RecordCardBaseViewModel(Of DiscountCodeModel)
 

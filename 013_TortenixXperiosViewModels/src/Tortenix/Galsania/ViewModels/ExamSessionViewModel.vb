@@ -8,7 +8,7 @@ Imports Tortenix.Galsania.Models.Base
 Imports Tortenix.Galsania.Models.Pupil
 Imports Tortenix.Galsania.ViewModels.Core
 Imports Tortenix.Galsania.ViewModels.SQLite
-Namespace Global.Tortenix.Galsania.ViewModels
+Namespace Global.Tortenix.Xperios.ViewModels
 Partial Public Class ExamSessionViewModel
     Inherits RecordCardBaseViewModel(Of ExamSessionModel)
     Implements IPupilActivityParentViewModel, IActivityServiceViewModel

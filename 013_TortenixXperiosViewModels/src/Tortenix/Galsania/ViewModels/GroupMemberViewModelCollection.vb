@@ -3,9 +3,8 @@ Imports Tortenix.Galsania.Core
 Imports Tortenix.Galsania.Models
 Imports Tortenix.Galsania.DataProxy
 
-Namespace Global.Tortenix.Galsania.ViewModels
+Namespace Global.Tortenix.Xperios.ViewModels
 Partial Public Class GroupMemberViewModelCollection
-  Inherits ViewModelCollectionBase
 
 #Region "Lookups"
   Public Async Function GetLookupByGroupIDAsync(GroupID As Guid, Optional ClearList As Boolean = True) As Task(Of ServerReplyContext)

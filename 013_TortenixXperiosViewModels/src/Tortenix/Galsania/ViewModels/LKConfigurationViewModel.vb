@@ -9,7 +9,7 @@ Imports Tortenix.Galsania.Core
 Imports Tortenix.Galsania.DataProxy
 Imports Tortenix.Galsania.Models
 
-Namespace Global.Tortenix.Galsania.ViewModels
+Namespace Global.Tortenix.Xperios.ViewModels
 Partial Public Class LKConfigurationViewModel
     Inherits LKBaseViewModel
     Implements ILKConfigurationViewModel

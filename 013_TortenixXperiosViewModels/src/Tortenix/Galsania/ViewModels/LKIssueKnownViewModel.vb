@@ -3,7 +3,7 @@ Imports Tortenix.Galsania.DataProxy
 Imports Tortenix.Galsania.Core
 Imports Tortenix.Galsania.Models
 
-Namespace Global.Tortenix.Galsania.ViewModels
+Namespace Global.Tortenix.Xperios.ViewModels
 
 Public Class LKIssueKnownViewModel
   Inherits LKBaseViewModel

@@ -3,7 +3,7 @@ Option Infer Off
 Option Strict On
 
 Imports Tortenix.Xperios.ViewModels
-Namespace Global.Tortenix.Galsania.ViewModels
+Namespace Global.Tortenix.Xperios.ViewModels
 
 	''' <summary>
 	''' This exposes one workflow step's fields for binding. Each field comes with a _Label, a

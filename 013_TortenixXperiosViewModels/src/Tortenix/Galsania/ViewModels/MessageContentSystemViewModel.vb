@@ -3,7 +3,7 @@ Imports Tortenix.Galsania.Core
 Imports Tortenix.Galsania.Models
 Imports Tortenix.Galsania.DataProxy
 
-Namespace Global.Tortenix.Galsania.ViewModels
+Namespace Global.Tortenix.Xperios.ViewModels
 
 ''' <summary>
 ''' Dialog that hosts a MessageContentManagerViewModel and forwards toolbar, command, save and load

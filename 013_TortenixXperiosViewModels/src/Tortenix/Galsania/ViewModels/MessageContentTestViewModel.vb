@@ -3,7 +3,7 @@ Imports Tortenix.Galsania.Core
 Imports Tortenix.Galsania.DataProxy
 Imports Tortenix.Galsania.Models
 
-Namespace Global.Tortenix.Galsania.ViewModels
+Namespace Global.Tortenix.Xperios.ViewModels
 
 ''' <summary>
 ''' Builds an HTML email preview from the master template, the content, placeholder links and

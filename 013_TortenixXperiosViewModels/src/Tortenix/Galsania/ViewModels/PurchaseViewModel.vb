@@ -2,7 +2,7 @@ Imports Tortenix.Xperios.ViewModels
 Imports Tortenix.Galsania.Client
 Imports Tortenix.Galsania.Core
 
-Namespace Global.Tortenix.Galsania.ViewModels
+Namespace Global.Tortenix.Xperios.ViewModels
 Partial Public Class PurchaseViewModel
     Inherits ListModifyItemBaseViewModel
 

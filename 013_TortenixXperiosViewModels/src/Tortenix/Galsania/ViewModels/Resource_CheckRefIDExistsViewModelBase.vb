@@ -5,7 +5,7 @@ Imports Tortenix.Core.ViewModels
 Imports Tortenix.Galsania.Models
 Imports Tortenix.Galsania.Shared.ViewModels
 
-Namespace Global.Tortenix.Galsania.ViewModels
+Namespace Global.Tortenix.Xperios.ViewModels
   Public Class Resource_CheckRefIDExistsViewModelCollection
     Inherits ListBaseViewModelCollection(Of Resource_CheckRefIDExistsViewModel)
 

@@ -4,7 +4,7 @@ Imports Tortenix.Core
 Imports Tortenix.Core.ViewModels
 Imports Tortenix.Galsania.Models
 
-Namespace Global.Tortenix.Galsania.ViewModels
+Namespace Global.Tortenix.Xperios.ViewModels
   Public Class Resource_SelectByRefIDAndTeacherIDViewModelCollection
     Inherits ListBaseViewModelCollection(Of Resource_SelectByRefIDAndTeacherIDViewModel)
 

@@ -1,7 +1,7 @@
 Imports Tortenix.Xperios.ViewModels
 Imports Tortenix.Galsania.Core
 
-Namespace Global.Tortenix.Galsania.ViewModels
+Namespace Global.Tortenix.Xperios.ViewModels
 Partial Public Class ServiceRequestViewModel
     Inherits ListModifyItemBaseViewModel
 

@@ -3,7 +3,7 @@ Imports Tortenix.Galsania.Core
 Imports Tortenix.Galsania.Models
 Imports System.ComponentModel
 
-Namespace Global.Tortenix.Galsania.ViewModels
+Namespace Global.Tortenix.Xperios.ViewModels
 
     Partial Public Class ServiceRequestViewModel
         Inherits ListModifyItemBaseViewModel

@@ -4,7 +4,7 @@ Imports Tortenix.Galsania.Client
 Imports Tortenix.Galsania.Core
 Imports System.Text.Json
 Imports Tortenix.Galsania.Core.Mapping
-Namespace Global.Tortenix.Galsania.ViewModels
+Namespace Global.Tortenix.Xperios.ViewModels
 Partial Public Class StudyWB
     Inherits ImportModelBase
 
@@ -54,11 +54,6 @@ Partial Public Class StudyWB
     Private _DiscountAmt As Decimal
     Private _OutstandingBalance As Decimal
     Private _CentreName As String
-    ''' <summary>
-    ''' RoomDsc is a public field, not a property. It has no backing variable and no Import
-    ''' attribute, and Type.GetProperties does not return it.
-    ''' </summary>
-    Public RoomDsc As String
     Private _Term1Weeks As Integer
     Private _Term2Weeks As Integer
     Private _Term3Weeks As Integer

@@ -6,7 +6,7 @@ Imports Tortenix.Galsania.DataProxy
 Imports Tortenix.Galsania.Models
 Imports Tortenix.Galsania.Shared.ViewModels
 
-Namespace Global.Tortenix.Galsania.ViewModels
+Namespace Global.Tortenix.Xperios.ViewModels
     ''' <summary>
     ''' Holds the column view models of one table. It loads them as full records or as lookups,
     ''' saves changes, and pushes changed or deleted columns to linked synchronised tables.
@@ -386,7 +386,7 @@ Namespace Global.Tortenix.Galsania.ViewModels
 
         Public Async Function GetListAsync(ByVal Offset As Integer, ByVal Take As Integer) As Task(Of ServerReplyContext)
             Using DataProxy As New TableColumnProxy(UseMaster, False)
-                Dim ServerReplyModelList = Await DataProxy.GetTableColumnListAsync(GalsaniaViewModel.IncludeArchive, Offset, Take)
+                Dim ServerReplyModelList = Await DataProxy.GetTableColumnListAsync(XperiosViewModel.IncludeArchive, Offset, Take)
                 ' Offset 0 replaces the list and any other offset appends to it. For example,
                 ' Offset 0 with Take 50 loads the first page, and Offset 50 adds the next page.
                 Await LoadListAsync(ServerReplyModelList, Offset = 0)

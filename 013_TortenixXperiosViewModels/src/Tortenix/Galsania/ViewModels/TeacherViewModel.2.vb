@@ -7,7 +7,7 @@ Imports VelneNor.SDK.DTO
 Imports Tortenix.Galsania.DataProxy
 Imports Tortenix.Galsania.ViewModels.Utils
 
-Namespace Global.Tortenix.Galsania.ViewModels
+Namespace Global.Tortenix.Xperios.ViewModels
     Partial Public Class TeacherViewModel
         Implements IContactTypeViewModel, IActivityClientViewModel
         ''' <summary>

@@ -4,7 +4,7 @@ Imports Tortenix.Galsania.Core
 Imports Tortenix.Galsania.Models
 Imports Tortenix.Galsania.DataProxy
 
-Namespace Global.Tortenix.Galsania.ViewModels
+Namespace Global.Tortenix.Xperios.ViewModels
 Partial Public Class TeacherViewModel
     Inherits RecordCardBaseViewModel(Of TeacherModel)
     Implements IContactTypeViewModel, IActivityClientViewModel

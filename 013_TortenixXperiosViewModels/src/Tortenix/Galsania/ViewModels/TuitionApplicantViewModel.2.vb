@@ -4,7 +4,7 @@ Imports Tortenix.Core.ViewModels
 Imports Tortenix.Core.ViewModels.TortenixCoreEnums
 Imports Tortenix.Galsania.Shared.ViewModels
 
-Namespace Global.Tortenix.Galsania.ViewModels
+Namespace Global.Tortenix.Xperios.ViewModels
 Partial Public Class TuitionApplicantViewModel
     Inherits PupilActivityViewModel
 

@@ -3,40 +3,14 @@ Imports Tortenix.Core
 Imports Tortenix.Core.Models
 Imports Tortenix.Core.ViewModels
 
-Namespace Global.Tortenix.Galsania.ViewModels
+Namespace Global.Tortenix.Xperios.ViewModels
     Partial Public Class TuitionApplicantViewModel
         Inherits PupilActivityViewModel
 
-        Public ReadOnly Property InterestSource_Archive_Label() As String
-            Get
-                Dim strOut As String = ""
-                If UserGetLabelDsc("InterestSource_Archive", strOut) = False Then
-                    strOut = [Shared].ViewModels.GalsaniaLanguage.GetLanguageString("Archive", "Archive")
-                End If
 
-                Return strOut
-            End Get
-        End Property
-
-        Public ReadOnly Property InterestSource_Archive_Visible() As Boolean
-            Get
-                Select Case (UserCodeCheckVisibility("InterestSource_Archive"))
-                    Case TortenixCoreEnums.CheckVisibilityEnum.Forbidden
-                        Return False
-                    Case TortenixCoreEnums.CheckVisibilityEnum.Allowed
-                        Return True
-                    Case TortenixCoreEnums.CheckVisibilityEnum.Code
-                        Select Case (Me.ViewMode)
-                            Case Else
-                                Return True
-                        End Select
-                    Case Else
-                        Return False
-                End Select
-            End Get
-        End Property
 
 #Region " LeaveReason_ "
+        Private m_LeaveReason_LeaveReasonLK As LKLeaveReasonViewModel
         ''' <summary>
         ''' Resolves the leave reason record for LeaveReason. The order is: the owning parent's own
         ''' entry, then the cached match, then a linear search of the lookup list. Returns Nothing
@@ -125,7 +99,7 @@ Namespace Global.Tortenix.Galsania.ViewModels
         Public ReadOnly Property LeaveReason_DisplayName() As String
             Get
                 ' Design surfaces get a fixed placeholder so no lookup runs without loaded data.
-                If (Core.ViewModels.Bootstrapper.IsDesignMode) Then
+                If (Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode) Then
                     Return "(DisplayName)"
                 End If
                 ' The null-conditional call yields Nothing when no leave reason resolves.
@@ -133,382 +107,41 @@ Namespace Global.Tortenix.Galsania.ViewModels
             End Get
         End Property
 
-        ''' <summary>
-        ''' MaxLength 30 is carried on the attribute for editors of this column.
-        ''' </summary>
-        <VSEditor("tblLeaveReason", "LeaveReasonDsc", MaxLength:=30)>
-        Public ReadOnly Property LeaveReason_LeaveReasonDsc() As String
-            Get
-                If (Core.ViewModels.Bootstrapper.IsDesignMode) Then
-                    Return "(LeaveReasonDsc Value)"
-                End If
-                Return LeaveReason_LeaveReasonLK?.LeaveReasonDsc
-            End Get
-        End Property
-        ''' <summary>
-        ''' A per-user label for this field key takes priority. Otherwise the language string is
-        ''' used, with the English text as its default.
-        ''' </summary>
-        Public ReadOnly Property LeaveReason_LeaveReasonDsc_Label() As String
-            Get
-                Dim strOut As String = ""
-                If UserGetLabelDsc("LeaveReason_LeaveReasonDsc", strOut) = False Then
-                    strOut = [Shared].ViewModels.GalsaniaLanguage.GetLanguageString("LeaveReasonDsc", "Leave Reason")
-                End If
-
-                Return strOut
-            End Get
-        End Property
 
 
-        Public ReadOnly Property LeaveReason_LeaveReasonDsc_Visible() As Boolean
-            Get
-                ' Forbidden and Allowed are per-user decisions that override the rules below. Code
-                ' defers to this property's own logic, and any other result hides the field.
-                Select Case (UserCodeCheckVisibility("LeaveReason_LeaveReasonDsc"))
-                    Case TortenixCoreEnums.CheckVisibilityEnum.Forbidden
-                        Return False
-                    Case TortenixCoreEnums.CheckVisibilityEnum.Allowed
-                        Return True
-                    Case TortenixCoreEnums.CheckVisibilityEnum.Code
-                        If (Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Output) Then
-                            ' VB string equality treats Nothing as "". An unlinked leave reason
-                            ' therefore hides this field in Output mode as well as an empty
-                            ' description does.
-                            If (Me.LeaveReason_LeaveReasonDsc = "") Then
-                                Return False
-                            Else
-                                Return True
-                            End If
-                        Else
-                            Return True
-                        End If
-                    Case Else
-                        Return False
-                End Select
-            End Get
-        End Property
 
-        <VSEditor("tblLeaveReason", "ApplyToTuition")>
-        Public ReadOnly Property LeaveReason_ApplyToTuition() As Boolean
-            Get
-                If (Core.ViewModels.Bootstrapper.IsDesignMode) Then
-                    ' Returning Nothing from a Boolean property yields False, so the designer
-                    ' shows an unchecked box.
-                    Return Nothing
-                End If
-                ' When no leave reason resolves, the Nothing from ?. converts to False. An
-                ' unlinked record therefore reads the same as one whose flag is off.
-                Return LeaveReason_LeaveReasonLK?.ApplyToTuition
-            End Get
-        End Property
 
-        Public ReadOnly Property LeaveReason_ApplyToTuition_Label() As String
-            Get
-                Dim strOut As String = ""
-                If UserGetLabelDsc("LeaveReason_ApplyToTuition", strOut) = False Then
-                    strOut = [Shared].ViewModels.GalsaniaLanguage.GetLanguageString("ApplyToTuition", "Apply To Tuition")
-                End If
 
-                Return strOut
-            End Get
-        End Property
 
-        Public ReadOnly Property LeaveReason_ApplyToTuition_Visible() As Boolean
-            Get
-                ' Under Code visibility this flag is shown in every view mode, including when no
-                ' leave reason is linked.
-                Select Case (UserCodeCheckVisibility("LeaveReason_ApplyToTuition"))
-                    Case TortenixCoreEnums.CheckVisibilityEnum.Forbidden
-                        Return False
-                    Case TortenixCoreEnums.CheckVisibilityEnum.Allowed
-                        Return True
-                    Case TortenixCoreEnums.CheckVisibilityEnum.Code
-                        Select Case (Me.ViewMode)
-                            Case Else
-                                Return True
-                        End Select
-                    Case Else
-                        Return False
-                End Select
-            End Get
-        End Property
 
-        <VSEditor("tblLeaveReason", "ApplyToGroupMemberships")>
-        Public ReadOnly Property LeaveReason_ApplyToGroupMemberships() As Boolean
-            Get
-                If (Core.ViewModels.Bootstrapper.IsDesignMode) Then
-                    Return Nothing
-                End If
-                Return LeaveReason_LeaveReasonLK?.ApplyToGroupMemberships
-            End Get
-        End Property
 
-        Public ReadOnly Property LeaveReason_ApplyToGroupMemberships_Label() As String
-            Get
-                Dim strOut As String = ""
-                If UserGetLabelDsc("LeaveReason_ApplyToGroupMemberships", strOut) = False Then
-                    strOut = [Shared].ViewModels.GalsaniaLanguage.GetLanguageString("ApplyToGroupMemberships", "Apply To Group Memberships")
-                End If
 
-                Return strOut
-            End Get
-        End Property
 
-        Public ReadOnly Property LeaveReason_ApplyToGroupMemberships_Visible() As Boolean
-            Get
-                Select Case (UserCodeCheckVisibility("LeaveReason_ApplyToGroupMemberships"))
-                    Case TortenixCoreEnums.CheckVisibilityEnum.Forbidden
-                        Return False
-                    Case TortenixCoreEnums.CheckVisibilityEnum.Allowed
-                        Return True
-                    Case TortenixCoreEnums.CheckVisibilityEnum.Code
-                        Select Case (Me.ViewMode)
-                            Case Else
-                                Return True
-                        End Select
-                    Case Else
-                        Return False
-                End Select
-            End Get
-        End Property
 
-        <VSEditor("tblLeaveReason", "ApplyToHires")>
-        Public ReadOnly Property LeaveReason_ApplyToHires() As Boolean
-            Get
-                If (Core.ViewModels.Bootstrapper.IsDesignMode) Then
-                    Return Nothing
-                End If
-                Return LeaveReason_LeaveReasonLK?.ApplyToHires
-            End Get
-        End Property
 
-        Public ReadOnly Property LeaveReason_ApplyToHires_Label() As String
-            Get
-                Dim strOut As String = ""
-                If UserGetLabelDsc("LeaveReason_ApplyToHires", strOut) = False Then
-                    strOut = [Shared].ViewModels.GalsaniaLanguage.GetLanguageString("ApplyToHires", "Apply To Hires")
-                End If
 
-                Return strOut
-            End Get
-        End Property
 
-        Public ReadOnly Property LeaveReason_ApplyToHires_Visible() As Boolean
-            Get
-                Select Case (UserCodeCheckVisibility("LeaveReason_ApplyToHires"))
-                    Case TortenixCoreEnums.CheckVisibilityEnum.Forbidden
-                        Return False
-                    Case TortenixCoreEnums.CheckVisibilityEnum.Allowed
-                        Return True
-                    Case TortenixCoreEnums.CheckVisibilityEnum.Code
-                        Select Case (Me.ViewMode)
-                            Case Else
-                                Return True
-                        End Select
-                    Case Else
-                        Return False
-                End Select
-            End Get
-        End Property
 
-        <VSEditor("tblLeaveReason", "ApplyToEvents")>
-        Public ReadOnly Property LeaveReason_ApplyToEvents() As Boolean
-            Get
-                If (Core.ViewModels.Bootstrapper.IsDesignMode) Then
-                    Return Nothing
-                End If
-                Return LeaveReason_LeaveReasonLK?.ApplyToEvents
-            End Get
-        End Property
 
-        Public ReadOnly Property LeaveReason_ApplyToEvents_Label() As String
-            Get
-                Dim strOut As String = ""
-                If UserGetLabelDsc("LeaveReason_ApplyToEvents", strOut) = False Then
-                    strOut = [Shared].ViewModels.GalsaniaLanguage.GetLanguageString("ApplyToEvents", "Apply To Events")
-                End If
 
-                Return strOut
-            End Get
-        End Property
 
-        Public ReadOnly Property LeaveReason_ApplyToEvents_Visible() As Boolean
-            Get
-                Select Case (UserCodeCheckVisibility("LeaveReason_ApplyToEvents"))
-                    Case TortenixCoreEnums.CheckVisibilityEnum.Forbidden
-                        Return False
-                    Case TortenixCoreEnums.CheckVisibilityEnum.Allowed
-                        Return True
-                    Case TortenixCoreEnums.CheckVisibilityEnum.Code
-                        Select Case (Me.ViewMode)
-                            Case Else
-                                Return True
-                        End Select
-                    Case Else
-                        Return False
-                End Select
-            End Get
-        End Property
 
-        <VSEditor("tblLeaveReason", "ApplyToAuditions")>
-        Public ReadOnly Property LeaveReason_ApplyToAuditions() As Boolean
-            Get
-                If (Core.ViewModels.Bootstrapper.IsDesignMode) Then
-                    Return Nothing
-                End If
-                Return LeaveReason_LeaveReasonLK?.ApplyToAuditions
-            End Get
-        End Property
 
-        Public ReadOnly Property LeaveReason_ApplyToAuditions_Label() As String
-            Get
-                Dim strOut As String = ""
-                If UserGetLabelDsc("LeaveReason_ApplyToAuditions", strOut) = False Then
-                    strOut = [Shared].ViewModels.GalsaniaLanguage.GetLanguageString("ApplyToAuditions", "Apply To Auditions")
-                End If
 
-                Return strOut
-            End Get
-        End Property
 
-        Public ReadOnly Property LeaveReason_ApplyToAuditions_Visible() As Boolean
-            Get
-                Select Case (UserCodeCheckVisibility("LeaveReason_ApplyToAuditions"))
-                    Case TortenixCoreEnums.CheckVisibilityEnum.Forbidden
-                        Return False
-                    Case TortenixCoreEnums.CheckVisibilityEnum.Allowed
-                        Return True
-                    Case TortenixCoreEnums.CheckVisibilityEnum.Code
-                        Select Case (Me.ViewMode)
-                            Case Else
-                                Return True
-                        End Select
-                    Case Else
-                        Return False
-                End Select
-            End Get
-        End Property
 
-        <VSEditor("tblLeaveReason", "ApplyToExams")>
-        Public ReadOnly Property LeaveReason_ApplyToExams() As Boolean
-            Get
-                If (Core.ViewModels.Bootstrapper.IsDesignMode) Then
-                    Return Nothing
-                End If
-                Return LeaveReason_LeaveReasonLK?.ApplyToExams
-            End Get
-        End Property
-
-        Public ReadOnly Property LeaveReason_ApplyToExams_Label() As String
-            Get
-                Dim strOut As String = ""
-                If UserGetLabelDsc("LeaveReason_ApplyToExams", strOut) = False Then
-                    strOut = [Shared].ViewModels.GalsaniaLanguage.GetLanguageString("ApplyToExams", "Apply To Exams")
-                End If
-
-                Return strOut
-            End Get
-        End Property
-
-        Public ReadOnly Property LeaveReason_ApplyToExams_Visible() As Boolean
-            Get
-                Select Case (UserCodeCheckVisibility("LeaveReason_ApplyToExams"))
-                    Case TortenixCoreEnums.CheckVisibilityEnum.Forbidden
-                        Return False
-                    Case TortenixCoreEnums.CheckVisibilityEnum.Allowed
-                        Return True
-                    Case TortenixCoreEnums.CheckVisibilityEnum.Code
-                        Select Case (Me.ViewMode)
-                            Case Else
-                                Return True
-                        End Select
-                    Case Else
-                        Return False
-                End Select
-            End Get
-        End Property
-
-        <VSEditor("tblLeaveReason", "ApplyToStudies")>
-        Public ReadOnly Property LeaveReason_ApplyToStudies() As Boolean
-            Get
-                If (Core.ViewModels.Bootstrapper.IsDesignMode) Then
-                    Return Nothing
-                End If
-                Return LeaveReason_LeaveReasonLK?.ApplyToStudies
-            End Get
-        End Property
-
-        Public ReadOnly Property LeaveReason_ApplyToStudies_Label() As String
-            Get
-                Dim strOut As String = ""
-                If UserGetLabelDsc("LeaveReason_ApplyToStudies", strOut) = False Then
-                    strOut = [Shared].ViewModels.GalsaniaLanguage.GetLanguageString("ApplyToStudies", "Apply To Studies")
-                End If
-
-                Return strOut
-            End Get
-        End Property
-
-        Public ReadOnly Property LeaveReason_ApplyToStudies_Visible() As Boolean
-            Get
-                Select Case (UserCodeCheckVisibility("LeaveReason_ApplyToStudies"))
-                    Case TortenixCoreEnums.CheckVisibilityEnum.Forbidden
-                        Return False
-                    Case TortenixCoreEnums.CheckVisibilityEnum.Allowed
-                        Return True
-                    Case TortenixCoreEnums.CheckVisibilityEnum.Code
-                        Select Case (Me.ViewMode)
-                            Case Else
-                                Return True
-                        End Select
-                    Case Else
-                        Return False
-                End Select
-            End Get
-        End Property
 
         <VSEditor("tblLeaveReason", "Archive")>
         Public ReadOnly Property LeaveReason_Archive() As Boolean
             Get
-                If (Core.ViewModels.Bootstrapper.IsDesignMode) Then
+                If (Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode) Then
                     Return Nothing
                 End If
                 Return LeaveReason_LeaveReasonLK?.Archive
             End Get
         End Property
 
-        Public ReadOnly Property LeaveReason_Archive_Label() As String
-            Get
-                Dim strOut As String = ""
-                If UserGetLabelDsc("LeaveReason_Archive", strOut) = False Then
-                    ' The language key "Archive" is shared with InterestSource_Archive_Label. The
-                    ' per-user override key differs, so each field can still be relabelled
-                    ' separately.
-                    strOut = [Shared].ViewModels.GalsaniaLanguage.GetLanguageString("Archive", "Archive")
-                End If
 
-                Return strOut
-            End Get
-        End Property
-
-        Public ReadOnly Property LeaveReason_Archive_Visible() As Boolean
-            Get
-                Select Case (UserCodeCheckVisibility("LeaveReason_Archive"))
-                    Case TortenixCoreEnums.CheckVisibilityEnum.Forbidden
-                        Return False
-                    Case TortenixCoreEnums.CheckVisibilityEnum.Allowed
-                        Return True
-                    Case TortenixCoreEnums.CheckVisibilityEnum.Code
-                        Select Case (Me.ViewMode)
-                            Case Else
-                                Return True
-                        End Select
-                    Case Else
-                        Return False
-                End Select
-            End Get
-        End Property
 
 #End Region
 
@@ -516,6 +149,7 @@ Namespace Global.Tortenix.Galsania.ViewModels
 
 
 #Region " LedgerCode_ "
+        Private m_LedgerCode_LedgerCodeLK As LKLedgerCodeViewModel
         ''' <summary>
         ''' Same resolution order and caching rules as LeaveReason_LeaveReasonLK, applied to
         ''' LedgerCode and LedgerCodeViewModel.
@@ -594,7 +228,7 @@ Namespace Global.Tortenix.Galsania.ViewModels
 
         Public ReadOnly Property LedgerCode_DisplayName() As String
             Get
-                If (Core.ViewModels.Bootstrapper.IsDesignMode) Then
+                If (Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode) Then
                     Return "(DisplayName)"
                 End If
                 Return LedgerCode_LedgerCodeLK?.DisplayName()
@@ -607,7 +241,7 @@ Namespace Global.Tortenix.Galsania.ViewModels
         <VSEditor("tblLedgerCode", "LedgerCodeDsc", MaxLength:=50)>
         Public ReadOnly Property LedgerCode_LedgerCodeDsc() As String
             Get
-                If (Core.ViewModels.Bootstrapper.IsDesignMode) Then
+                If (Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode) Then
                     Return "(LedgerCodeDsc Value)"
                 End If
                 Return LedgerCode_LedgerCodeLK?.LedgerCodeDsc
@@ -617,7 +251,7 @@ Namespace Global.Tortenix.Galsania.ViewModels
             Get
                 Dim strOut As String = ""
                 If UserGetLabelDsc("LedgerCode_LedgerCodeDsc", strOut) = False Then
-                    strOut = [Shared].ViewModels.GalsaniaLanguage.GetLanguageString("LedgerCodeDsc", "Ledger Code")
+                    strOut = GalsaniaLanguage.GetLanguageString("LedgerCodeDsc", "Ledger Code")
                 End If
 
                 Return strOut
@@ -633,7 +267,7 @@ Namespace Global.Tortenix.Galsania.ViewModels
                     Case TortenixCoreEnums.CheckVisibilityEnum.Allowed
                         Return True
                     Case TortenixCoreEnums.CheckVisibilityEnum.Code
-                        If (Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Output) Then
+                        If (Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Output) Then
                             ' Nothing compares equal to "" in VB, so an unlinked ledger code is
                             ' also hidden in Output mode.
                             If (Me.LedgerCode_LedgerCodeDsc = "") Then
@@ -653,7 +287,7 @@ Namespace Global.Tortenix.Galsania.ViewModels
         <VSEditor("tblLedgerCode", "LedgerCodeRef", MaxLength:=50)>
         Public ReadOnly Property LedgerCode_LedgerCodeRef() As String
             Get
-                If (Core.ViewModels.Bootstrapper.IsDesignMode) Then
+                If (Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode) Then
                     Return "(LedgerCodeRef Value)"
                 End If
                 Return LedgerCode_LedgerCodeLK?.LedgerCodeRef
@@ -663,7 +297,7 @@ Namespace Global.Tortenix.Galsania.ViewModels
             Get
                 Dim strOut As String = ""
                 If UserGetLabelDsc("LedgerCode_LedgerCodeRef", strOut) = False Then
-                    strOut = [Shared].ViewModels.GalsaniaLanguage.GetLanguageString("LedgerCodeRef", "Ledger Code Ref")
+                    strOut = GalsaniaLanguage.GetLanguageString("LedgerCodeRef", "Ledger Code Ref")
                 End If
 
                 Return strOut
@@ -679,7 +313,7 @@ Namespace Global.Tortenix.Galsania.ViewModels
                     Case TortenixCoreEnums.CheckVisibilityEnum.Allowed
                         Return True
                     Case TortenixCoreEnums.CheckVisibilityEnum.Code
-                        If (Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Output) Then
+                        If (Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Output) Then
                             ' As with the description, a missing link and a blank reference both
                             ' hide the field in Output mode.
                             If (Me.LedgerCode_LedgerCodeRef = "") Then
@@ -699,7 +333,7 @@ Namespace Global.Tortenix.Galsania.ViewModels
         <VSEditor("tblLedgerCode", "LedgerCodeType")>
         Public ReadOnly Property LedgerCode_LedgerCodeType() As Integer
             Get
-                If (Core.ViewModels.Bootstrapper.IsDesignMode) Then
+                If (Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode) Then
                     ' The designer shows the Asset case so the formatted text has a value to
                     ' render.
                     Return Enums.LedgerCodeTypeEnum.Asset
@@ -737,7 +371,7 @@ Namespace Global.Tortenix.Galsania.ViewModels
             Get
                 Dim strOut As String = ""
                 If UserGetLabelDsc("LedgerCode_LedgerCodeType", strOut) = False Then
-                    strOut = [Shared].ViewModels.GalsaniaLanguage.GetLanguageString("LedgerCodeType", "Ledger Code Type")
+                    strOut = GalsaniaLanguage.GetLanguageString("LedgerCodeType", "Ledger Code Type")
                 End If
 
                 Return strOut
@@ -753,7 +387,7 @@ Namespace Global.Tortenix.Galsania.ViewModels
                     Case TortenixCoreEnums.CheckVisibilityEnum.Allowed
                         Return True
                     Case TortenixCoreEnums.CheckVisibilityEnum.Code
-                        If (Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Output) Then
+                        If (Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Output) Then
                             ' In Output mode a type equal to nvm hides the field. Every other
                             ' value, including ones with no formatted text, stays visible.
                             If (Me.LedgerCode_LedgerCodeType = Enums.LedgerCodeTypeEnum.nvm) Then
@@ -806,7 +440,7 @@ Namespace Global.Tortenix.Galsania.ViewModels
         <VSEditor("tblLedgerCode", "Archive")>
         Public ReadOnly Property LedgerCode_Archive() As Boolean
             Get
-                If (Core.ViewModels.Bootstrapper.IsDesignMode) Then
+                If (Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode) Then
                     Return Nothing
                 End If
                 ' An unlinked ledger code reads as False here, the same as an entry that is not

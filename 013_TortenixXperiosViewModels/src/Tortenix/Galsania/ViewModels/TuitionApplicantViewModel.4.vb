@@ -3,7 +3,7 @@ Imports Tortenix.Core
 Imports Tortenix.Core.ViewModels
 Imports Tortenix.Core.ViewModels.TortenixCoreEnums
 
-Namespace Global.Tortenix.Galsania.ViewModels
+Namespace Global.Tortenix.Xperios.ViewModels
 Partial Public Class TuitionApplicantViewModel
     Inherits PupilActivityViewModel
 

@@ -10,7 +10,7 @@ Imports Tortenix.Galsania.ClientServices.PupilService
 Imports Tortenix.Galsania.ViewModels.ActivityJournalViewModel
 Imports Tortenix.Galsania.Models.ServiceTypeModel
 
-Namespace Global.Tortenix.Galsania.ViewModels
+Namespace Global.Tortenix.Xperios.ViewModels
 
     Partial Public Class TuitionApplicantViewModel
         Inherits PupilActivityViewModel
@@ -33,125 +33,14 @@ Namespace Global.Tortenix.Galsania.ViewModels
             End Get
         End Property
 
-        Public Overridable ReadOnly Property LKSchoolModel As Models.LKSchoolModel
-            Get
-                ' The first read starts a background fetch and returns Nothing. The model shows up
-                ' only on a later read, and no property change is raised when it arrives. Every
-                ' read while the field is still Nothing starts another fetch. There is no fetch
-                ' without a venue contact, or when its category is GENRL.
-                If Me.m_LKSchoolModel Is Nothing AndAlso VenueContactID_ContactLK IsNot Nothing AndAlso Not VenueContactID_ContactLK.ContactCategory = ContactModel.ContactCategoryEnum.GENRL Then
-                    System.Threading.Tasks.Task.Run(Async Function()
-                                                        Me.m_LKSchoolModel = Await ClientServiceProxy.PupilClient.PupilGetLKSchoolAsync(VenueContactID_ContactLK.ItemId, ActivityID)
-                                                    End Function)
-                End If
-
-                Return Me.m_LKSchoolModel
-
-            End Get
-        End Property
-
-        Public ReadOnly Property FundingDsc As String
-            Get
-                Return Me.LKSchoolModel?.FundingDsc
-            End Get
-        End Property
-
-        Public ReadOnly Property Funding_Visible As Boolean
-            Get
-                ' This stays False until the background school fetch has completed.
-                If Me.LKSchoolModel IsNot Nothing Then
-                    Return Me.LKSchoolModel.Funding.HasValue
-                Else
-                    Return False
-                End If
-            End Get
-        End Property
-        Public ReadOnly Property Funding_Label As String
-            Get
-                Return GalsaniaLanguage.GetLanguageString("Funding", "Funding")
-            End Get
-        End Property
 
 
-        Public Overrides ReadOnly Property PupilCurrentSchool As Guid?
-            Get
-                ' For school-direct tuition the venue contact is the pupil's current school. Every
-                ' other service type defers to the base class.
-                If Not IsSchoolDirectTuitionServiceType Then Return MyBase.PupilCurrentSchool
-                Return VenueContactID
-            End Get
-        End Property
 
-        Public Property TuitionIsExpanded As Boolean
-            Get
-                Return m_TuitionIsExpanded
-            End Get
-            Set(ByVal value As Boolean)
-                ' ChangePropertyValue returns True only when the value actually changes, so repeat
-                ' assignments raise nothing.
-                If ChangePropertyValue(m_TuitionIsExpanded, value, "") Then
-                    RaisePropertyChanged(NameOf(TuitionIsExpanded))
-                End If
-            End Set
-        End Property
 
-        Public Overrides Property EditActivity As Boolean
-            Get
-                Return m_EditActivity
-            End Get
-            Set(ByVal value As Boolean)
 
-                ' All the *_Visible properties depend on edit mode, so each must be raised here or
-                ' bound fields keep their old visibility. The toolbar is refreshed because its
-                ' actions depend on edit mode too.
-                If ChangePropertyValue(m_EditActivity, value, "") Then
-                    RaisePropertyChanged(NameOf(EditActivity))
-                    RaisePropertyChanged(NameOf(Status_Visible))
-                    RaisePropertyChanged(NameOf(Subject_Visible))
-                    RaisePropertyChanged(NameOf(StartDate_Visible))
-                    RaisePropertyChanged(NameOf(FinishDate_Visible))
-                    RaisePropertyChanged(NameOf(LeaveReason_Visible))
-                    RaisePropertyChanged(NameOf(ChargePeriod_Visible))
-                    RaisePropertyChanged(NameOf(Remission_Visible))
 
-                    RaisePropertyChanged(NameOf(Bursary1_Visible))
-                    RaisePropertyChanged(NameOf(Bursary2_Visible))
 
-                    RaisePropertyChanged(NameOf(Notes_Visible))
 
-                    ParentCollection.ParentUpdateableViewModel.RefreshToolBar(False)
-                End If
-
-            End Set
-        End Property
-
-        Public ReadOnly Property SchoolYearDsc As String
-            Get
-                ' The school year is derived from the configuration's education system and start
-                ' months, together with the pupil's DOB and year offset. It is "" until the lookup
-                ' is loaded.
-                If Me.LKTuitionApplicantViewModel IsNot Nothing Then
-                    Return PupilModel.SchoolYearDsc(CType(GalsaniaViewModel.CurrentConfiguration.EducationSystem, ConfigurationModel.EducationSystemEnum),
-                                                    CByte(GalsaniaViewModel.CurrentConfiguration.StartAcademicYearMonth),
-                                                    CByte(GalsaniaViewModel.CurrentConfiguration.StartSchoolYearMonth),
-                                                    CByte(GalsaniaViewModel.CurrentConfiguration.StartSchoolAge),
-                                                    Me.LKTuitionApplicantViewModel.DOB,
-                                                    Me.LKTuitionApplicantViewModel.SchoolYearOffset,
-                                                    Date.MinValue)
-
-                Else
-                    Return ""
-
-                End If
-
-            End Get
-        End Property
-
-        Public Overrides ReadOnly Property DropItemDescription As String
-            Get
-                Return $"{FirstName} {LastName}"
-            End Get
-        End Property
 
 #End Region
 
@@ -187,65 +76,15 @@ Namespace Global.Tortenix.Galsania.ViewModels
             End Get
         End Property
 
-        Public ReadOnly Property RequestDetail_Label As String
-            Get
-                Return GalsaniaLanguage.GetLanguageString("RequestDetail_Label", "Request Detail")
-            End Get
-        End Property
 
-        Public ReadOnly Property Teacher_Label As String
-            Get
-                Return GalsaniaLanguage.GetLanguageString("Teacher", "Teacher")
-            End Get
-        End Property
 
-        Public ReadOnly Property Start_Label As String
-            Get
-                Return GalsaniaLanguage.GetLanguageString("Start_Label", "Start")
-            End Get
-        End Property
 
-        Public ReadOnly Property DOB_Label As String
-            Get
-                Return GalsaniaLanguage.GetLanguageString("DOB", "DOB")
-            End Get
-        End Property
 
-        Public ReadOnly Property Pupil_Header As String
-            Get
-                Return GalsaniaLanguage.GetLanguageString("PupilDetails_Label", "Pupil Details")
-            End Get
-        End Property
 
-        Public ReadOnly Property Membership_Header As String
-            Get
-                Return GalsaniaLanguage.GetLanguageString("Membership_Header", "Membership")
-            End Get
-        End Property
 
-        Public ReadOnly Property Billing_Header As String
-            Get
-                Return GalsaniaLanguage.GetLanguageString("Finance_Label", "Finance")
-            End Get
-        End Property
 
-        Public ReadOnly Property SchoolYear_Label As String
-            Get
-                Return GalsaniaLanguage.GetLanguageString("SchoolYear", "School Year")
-            End Get
-        End Property
 
-        Public ReadOnly Property Name_Label As String
-            Get
-                Return GalsaniaLanguage.GetLanguageString("Name_Label", "Name")
-            End Get
-        End Property
 
-        Public ReadOnly Property PupilDetailsHeader_Label As String
-            Get
-                Return GalsaniaLanguage.GetLanguageString("PupilDetails_Label", "Pupil Details")
-            End Get
-        End Property
 
 #End Region
 
@@ -263,17 +102,6 @@ Namespace Global.Tortenix.Galsania.ViewModels
 
 #End Region
 
-        Public Overrides ReadOnly Property ActivityDsc As String
-            Get
-                ' The plan description is used only when the pupil is in activity and a plan is
-                ' set. In every other case it is the activity's own description.
-                If Not Me.IsInActivity OrElse Not Me.ActivityPlan.HasValue Then
-                    Return Me.Activity_ActivityDsc
-                Else
-                    Return Me.LKTuitionApplicantViewModel.ActivityPlanDsc
-                End If
-            End Get
-        End Property
 
         Public Overrides ReadOnly Property ActivityDate As Date
             Get
@@ -308,39 +136,13 @@ Namespace Global.Tortenix.Galsania.ViewModels
         End Property
 
 
-        Public Overrides ReadOnly Property VenueName As String
-            Get
-                Return Me.VenueContactID_DisplayName
-            End Get
-        End Property
 
         Public ReadOnly Property ActivityRef As String
             Get
                 Return Me.ApplicationRef
             End Get
         End Property
-        Public Overrides ReadOnly Property ProgressedTo As Guid?
-            Get
-                Return Me.LKTuitionApplicantViewModel.ProgressedTo
-            End Get
-        End Property
 
-        Public Overrides Async Function OKToSaveAsync() As Task(Of Core.ServerReplyContext)
-            Return Await MyBase.OKToSaveAsync()
-        End Function
-        Protected Friend Overrides ReadOnly Property LKServiceTypeViewModel As LKServiceTypeViewModel
-            Get
-                Return Me.ServiceType_ServiceTypeLK
-            End Get
-        End Property
-        Protected Friend Overrides ReadOnly Property ServiceTypeCategory As ServiceTypeModel.ServiceTypeCategoryEnum
-            Get
-                ' Returning Nothing gives the enum's default value when no service type lookup is
-                ' loaded.
-                If ServiceType_ServiceTypeLK IsNot Nothing Then Return ServiceType_ServiceTypeLK.ServiceTypeCategory Else Return Nothing
-            End Get
-
-        End Property
         ''' <summary>
         ''' Open-ended applications are always kept: this assignment overrides the start-date
         ''' exclusion above. With AcademicYearNo 2023 and StartAcademicYearMonth 9, the window is 1
@@ -376,22 +178,6 @@ Namespace Global.Tortenix.Galsania.ViewModels
         End Function
 
 #Region "ViewModel Specific Implemnetation"
-        ''' <summary>
-        ''' When a lookup arrives, the properties derived from it are raised so the bindings pick up
-        ''' the new values.
-        ''' </summary>
-        Protected Overrides Sub LookupPopulated(LookupName As String)
-            Select Case LookupName
-                Case nameof(ActivityPlan_ActivityPlanLK)
-                    RaisePropertyChanged(NameOf(VenueName_Visible))
-                    RaisePropertyChanged(NameOf(ActivityPlanDsc))
-                Case nameof(VenueContactID_ContactLK)
-                    RaisePropertyChanged(NameOf(VenueName))
-                    RaisePropertyChanged(NameOf(VenueContactID_ContactName_Visible))
-                    RaisePropertyChanged(NameOf(VenueContactID_DisplayName))
-            End Select
-
-        End Sub
 
         ''' <summary>
         ''' Each load runs in the background and is not awaited, so the tab can show before its data

@@ -5,7 +5,7 @@ Imports Tortenix.Core.ViewModels
 Imports Tortenix.Galsania.Models
 Imports Tortenix.Galsania.Shared.ViewModels
 
-Namespace Global.Tortenix.Galsania.ViewModels
+Namespace Global.Tortenix.Xperios.ViewModels
 
 Partial Public Class TuitionApplicantViewModel
     Inherits PupilActivityViewModel
@@ -42,19 +42,6 @@ Partial Public Class TuitionApplicantViewModel
         End Get
     End Property
 
-    Public Overrides ReadOnly Property Subsidy_ToolTip() As String
-        Get
-            ' Only a user-defined tooltip is used; there is no built-in default text.
-            Dim m_ToolTip As String = UserDefinedToolTip("Subsidy")
-            ' If UserDefinedToolTip returns Nothing, VB treats Nothing = "" as True and this
-            ' assignment turns it into an empty string. Callers therefore get "" rather than
-            ' Nothing when no tooltip is defined.
-            If m_ToolTip = "" Then
-                m_ToolTip = ""
-            End If
-            Return m_ToolTip
-        End Get
-    End Property
 
     Public ReadOnly Property SubsidyAmt_Formatted() As String
         Get
@@ -158,48 +145,7 @@ Partial Public Class TuitionApplicantViewModel
         End Get
     End Property
 
-    Public Overrides Property Tags() As String
-        Get
-            Dim m_Value As String
-            ' Design mode shows placeholder text so the field is not blank on a design surface.
-            If Bootstrapper.IsDesignMode = True Then
-                m_Value = "(Tags Value)"
-            ElseIf Me.ItemModel IsNot Nothing Then
-                m_Value = Me.ItemModel.Tags
-            ElseIf Me.LKTuitionApplicantViewModel IsNot Nothing Then
-                m_Value = Me.LKTuitionApplicantViewModel.GetValue(Of String)("Tags")
-            Else
-                ' With no source at all this is Nothing rather than "", and Tags_Visible treats
-                ' the two alike.
-                m_Value = Nothing
-            End If
-            Return m_Value
-        End Get
-        Set(value As String)
-            ' Assigning Nothing is ignored entirely: the stored tags stay unchanged and nothing is
-            ' marked modified. An empty string is accepted and stored.
-            If value IsNot Nothing AndAlso Me.ItemModel IsNot Nothing Then
-                Dim m_OldValue As String = Me.ItemModel.Tags
-                If ChangePropertyValue(Me.ItemModel.Tags, value, "Tags") = True Then
-                    RaisePropertyChanged("Tags")
-                End If
-                Me.ItemModel.MarkAsModified()
-                If Me.Attached = True Then Me.ParentCollection.Modified = True
-                Me.Modified = True
-                PropertyModified(Of String)("Tags", m_OldValue, True)
-            End If
-        End Set
-    End Property
 
-    Public Overrides ReadOnly Property Tags_Label() As String
-        Get
-            Dim m_Label As String = ""
-            If UserGetLabelDsc("Tags", m_Label) = False Then
-                m_Label = GalsaniaLanguage.GetLanguageString("Tags", "Tags")
-            End If
-            Return m_Label
-        End Get
-    End Property
 
     Public Overrides ReadOnly Property Tags_Visible() As Boolean
         Get
@@ -228,63 +174,8 @@ Partial Public Class TuitionApplicantViewModel
         End Get
     End Property
 
-    Public Overrides ReadOnly Property Tags_ToolTip() As String
-        Get
-            Dim m_ToolTip As String = UserDefinedToolTip("Tags")
-            If m_ToolTip = "" Then
-                m_ToolTip = ""
-            End If
-            Return m_ToolTip
-        End Get
-    End Property
 
-    Public Overrides Property TeacherID() As Guid?
-        Get
-            Dim m_Value As Guid?
-            If Bootstrapper.IsDesignMode = True Then
-                m_Value = Guid.Parse("00000000-0000-0000-0000-000000000000")
-            ElseIf Me.ItemModel IsNot Nothing Then
-                If Me.ItemModel.TeacherID.HasValue = True Then
-                    m_Value = Me.ItemModel.TeacherID
-                Else
-                    m_Value = Nothing
-                End If
-            ElseIf Me.LKTuitionApplicantViewModel IsNot Nothing Then
-                m_Value = Me.LKTuitionApplicantViewModel.GetValue(Of Guid?)("TeacherID")
-            Else
-                ' With no source at all the ID is Nothing, which the visibility rule treats as
-                ' empty.
-                m_Value = Nothing
-            End If
-            Return m_Value
-        End Get
-        Set(value As Guid?)
-            If Me.ItemModel IsNot Nothing Then
-                Dim m_OldValue As Guid? = Me.ItemModel.TeacherID
-                ' TeacherID_Visible is raised with the ID because in View mode visibility depends
-                ' on TeacherID.HasValue.
-                If ChangePropertyValue(Me.ItemModel.TeacherID, value, "TeacherID") = True Then
-                    RaisePropertyChanged("TeacherID")
-                    RaisePropertyChanged("TeacherID_Visible")
-                    RaisePropertyChanged("TeacherID_TeacherIDLK")
-                End If
-                Me.ItemModel.MarkAsModified()
-                If Me.Attached = True Then Me.ParentCollection.Modified = True
-                Me.Modified = True
-                PropertyModified(Of Guid?)("TeacherID", m_OldValue, True)
-            End If
-        End Set
-    End Property
 
-    Public Overrides ReadOnly Property TeacherID_Label() As String
-        Get
-            Dim m_Label As String = ""
-            If UserGetLabelDsc("TeacherID", m_Label) = False Then
-                m_Label = GalsaniaLanguage.GetLanguageString("TeacherID", "Teacher ID")
-            End If
-            Return m_Label
-        End Get
-    End Property
 
     Public Overrides Property TeacherID_IsChecked() As Boolean
         Get
@@ -340,67 +231,8 @@ Partial Public Class TuitionApplicantViewModel
         End Get
     End Property
 
-    Public Overrides ReadOnly Property TeacherID_ToolTip() As String
-        Get
-            Dim m_ToolTip As String = UserDefinedToolTip("TeacherID")
-            If m_ToolTip = "" Then
-                m_ToolTip = ""
-            End If
-            Return m_ToolTip
-        End Get
-    End Property
 
-    ''' <summary>
-    ''' Term ID getters use the same source order as SubsidyAmt. An ItemModel ID without a value
-    ''' comes back as Nothing.
-    ''' </summary>
-    Public Overrides Property Term1InvoiceLineID() As Guid?
-        Get
-            Dim m_Value As Guid?
-            If Bootstrapper.IsDesignMode = True Then
-                m_Value = Guid.Parse("00000000-0000-0000-0000-000000000000")
-            ElseIf Me.ItemModel IsNot Nothing Then
-                If Me.ItemModel.Term1InvoiceLineID.HasValue = True Then
-                    m_Value = Me.ItemModel.Term1InvoiceLineID
-                Else
-                    m_Value = Nothing
-                End If
-            ElseIf Me.LKTuitionApplicantViewModel IsNot Nothing Then
-                m_Value = Me.LKTuitionApplicantViewModel.GetValue(Of Guid?)("Term1InvoiceLineID")
-            Else
-                m_Value = Nothing
-            End If
-            Return m_Value
-        End Get
-        Set(value As Guid?)
-            ' Like the other setters, this writes only through ItemModel. It marks the record
-            ' modified even when the ID is unchanged.
-            If Me.ItemModel IsNot Nothing Then
-                Dim m_OldValue As Guid? = Me.ItemModel.Term1InvoiceLineID
-                If ChangePropertyValue(Me.ItemModel.Term1InvoiceLineID, value, "Term1InvoiceLineID") = True Then
-                    RaisePropertyChanged("Term1InvoiceLineID")
-                    ' Visibility is raised with the ID because in View mode it depends on
-                    ' Term1InvoiceLineID.HasValue.
-                    RaisePropertyChanged("Term1InvoiceLineID_Visible")
-                    RaisePropertyChanged("Term1InvoiceLineID_Term1InvoiceLineIDLK")
-                End If
-                Me.ItemModel.MarkAsModified()
-                If Me.Attached = True Then Me.ParentCollection.Modified = True
-                Me.Modified = True
-                PropertyModified(Of Guid?)("Term1InvoiceLineID", m_OldValue, True)
-            End If
-        End Set
-    End Property
 
-    Public Overrides ReadOnly Property Term1InvoiceLineID_Label() As String
-        Get
-            Dim m_Label As String = ""
-            If UserGetLabelDsc("Term1InvoiceLineID", m_Label) = False Then
-                m_Label = GalsaniaLanguage.GetLanguageString("Term1InvoiceLineID", "Term 1Invoice Line ID")
-            End If
-            Return m_Label
-        End Get
-    End Property
 
     ''' <summary>
     ''' Derived from Term1InvoiceLineID.HasValue; it has no storage of its own.
@@ -447,58 +279,8 @@ Partial Public Class TuitionApplicantViewModel
         End Get
     End Property
 
-    Public Overrides ReadOnly Property Term1InvoiceLineID_ToolTip() As String
-        Get
-            Dim m_ToolTip As String = UserDefinedToolTip("Term1InvoiceLineID")
-            If m_ToolTip = "" Then
-                m_ToolTip = ""
-            End If
-            Return m_ToolTip
-        End Get
-    End Property
 
-    Public Overrides Property Term2InvoiceLineID() As Guid?
-        Get
-            Dim m_Value As Guid?
-            If Bootstrapper.IsDesignMode = True Then
-                m_Value = Guid.Parse("00000000-0000-0000-0000-000000000000")
-            ElseIf Me.ItemModel IsNot Nothing Then
-                If Me.ItemModel.Term2InvoiceLineID.HasValue = True Then
-                    m_Value = Me.ItemModel.Term2InvoiceLineID
-                Else
-                    m_Value = Nothing
-                End If
-            ElseIf Me.LKTuitionApplicantViewModel IsNot Nothing Then
-                m_Value = Me.LKTuitionApplicantViewModel.GetValue(Of Guid?)("Term2InvoiceLineID")
-            Else
-                m_Value = Nothing
-            End If
-            Return m_Value
-        End Get
-        Set(value As Guid?)
-            If Me.ItemModel IsNot Nothing Then
-                Dim m_OldValue As Guid? = Me.ItemModel.Term2InvoiceLineID
-                If ChangePropertyValue(Me.ItemModel.Term2InvoiceLineID, value, "Term2InvoiceLineID") = True Then
-                    RaisePropertyChanged("Term2InvoiceLineID")
-                    RaisePropertyChanged("Term2InvoiceLineID_Visible")
-                End If
-                Me.ItemModel.MarkAsModified()
-                If Me.Attached = True Then Me.ParentCollection.Modified = True
-                Me.Modified = True
-                PropertyModified(Of Guid?)("Term2InvoiceLineID", m_OldValue, True)
-            End If
-        End Set
-    End Property
 
-    Public Overrides ReadOnly Property Term2InvoiceLineID_Label() As String
-        Get
-            Dim m_Label As String = ""
-            If UserGetLabelDsc("Term2InvoiceLineID", m_Label) = False Then
-                m_Label = GalsaniaLanguage.GetLanguageString("Term2InvoiceLineID", "Term 2Invoice Line ID")
-            End If
-            Return m_Label
-        End Get
-    End Property
 
     Public Overrides Property Term2InvoiceLineID_IsChecked() As Boolean
         Get
@@ -542,58 +324,8 @@ Partial Public Class TuitionApplicantViewModel
         End Get
     End Property
 
-    Public Overrides ReadOnly Property Term2InvoiceLineID_ToolTip() As String
-        Get
-            Dim m_ToolTip As String = UserDefinedToolTip("Term2InvoiceLineID")
-            If m_ToolTip = "" Then
-                m_ToolTip = ""
-            End If
-            Return m_ToolTip
-        End Get
-    End Property
 
-    Public Overrides Property Term3InvoiceLineID() As Guid?
-        Get
-            Dim m_Value As Guid?
-            If Bootstrapper.IsDesignMode = True Then
-                m_Value = Guid.Parse("00000000-0000-0000-0000-000000000000")
-            ElseIf Me.ItemModel IsNot Nothing Then
-                If Me.ItemModel.Term3InvoiceLineID.HasValue = True Then
-                    m_Value = Me.ItemModel.Term3InvoiceLineID
-                Else
-                    m_Value = Nothing
-                End If
-            ElseIf Me.LKTuitionApplicantViewModel IsNot Nothing Then
-                m_Value = Me.LKTuitionApplicantViewModel.GetValue(Of Guid?)("Term3InvoiceLineID")
-            Else
-                m_Value = Nothing
-            End If
-            Return m_Value
-        End Get
-        Set(value As Guid?)
-            If Me.ItemModel IsNot Nothing Then
-                Dim m_OldValue As Guid? = Me.ItemModel.Term3InvoiceLineID
-                If ChangePropertyValue(Me.ItemModel.Term3InvoiceLineID, value, "Term3InvoiceLineID") = True Then
-                    RaisePropertyChanged("Term3InvoiceLineID")
-                    RaisePropertyChanged("Term3InvoiceLineID_Visible")
-                End If
-                Me.ItemModel.MarkAsModified()
-                If Me.Attached = True Then Me.ParentCollection.Modified = True
-                Me.Modified = True
-                PropertyModified(Of Guid?)("Term3InvoiceLineID", m_OldValue, True)
-            End If
-        End Set
-    End Property
 
-    Public Overrides ReadOnly Property Term3InvoiceLineID_Label() As String
-        Get
-            Dim m_Label As String = ""
-            If UserGetLabelDsc("Term3InvoiceLineID", m_Label) = False Then
-                m_Label = GalsaniaLanguage.GetLanguageString("Term3InvoiceLineID", "Term 3Invoice Line ID")
-            End If
-            Return m_Label
-        End Get
-    End Property
 
     Public Overrides Property Term3InvoiceLineID_IsChecked() As Boolean
         Get
@@ -637,58 +369,8 @@ Partial Public Class TuitionApplicantViewModel
         End Get
     End Property
 
-    Public Overrides ReadOnly Property Term3InvoiceLineID_ToolTip() As String
-        Get
-            Dim m_ToolTip As String = UserDefinedToolTip("Term3InvoiceLineID")
-            If m_ToolTip = "" Then
-                m_ToolTip = ""
-            End If
-            Return m_ToolTip
-        End Get
-    End Property
 
-    Public Overrides Property Term4InvoiceLineID() As Guid?
-        Get
-            Dim m_Value As Guid?
-            If Bootstrapper.IsDesignMode = True Then
-                m_Value = Guid.Parse("00000000-0000-0000-0000-000000000000")
-            ElseIf Me.ItemModel IsNot Nothing Then
-                If Me.ItemModel.Term4InvoiceLineID.HasValue = True Then
-                    m_Value = Me.ItemModel.Term4InvoiceLineID
-                Else
-                    m_Value = Nothing
-                End If
-            ElseIf Me.LKTuitionApplicantViewModel IsNot Nothing Then
-                m_Value = Me.LKTuitionApplicantViewModel.GetValue(Of Guid?)("Term4InvoiceLineID")
-            Else
-                m_Value = Nothing
-            End If
-            Return m_Value
-        End Get
-        Set(value As Guid?)
-            If Me.ItemModel IsNot Nothing Then
-                Dim m_OldValue As Guid? = Me.ItemModel.Term4InvoiceLineID
-                If ChangePropertyValue(Me.ItemModel.Term4InvoiceLineID, value, "Term4InvoiceLineID") = True Then
-                    RaisePropertyChanged("Term4InvoiceLineID")
-                    RaisePropertyChanged("Term4InvoiceLineID_Visible")
-                End If
-                Me.ItemModel.MarkAsModified()
-                If Me.Attached = True Then Me.ParentCollection.Modified = True
-                Me.Modified = True
-                PropertyModified(Of Guid?)("Term4InvoiceLineID", m_OldValue, True)
-            End If
-        End Set
-    End Property
 
-    Public Overrides ReadOnly Property Term4InvoiceLineID_Label() As String
-        Get
-            Dim m_Label As String = ""
-            If UserGetLabelDsc("Term4InvoiceLineID", m_Label) = False Then
-                m_Label = GalsaniaLanguage.GetLanguageString("Term4InvoiceLineID", "Term 4Invoice Line ID")
-            End If
-            Return m_Label
-        End Get
-    End Property
 
     Public Overrides Property Term4InvoiceLineID_IsChecked() As Boolean
         Get
@@ -708,66 +390,6 @@ Partial Public Class TuitionApplicantViewModel
     End Property
 
 
-    ''' <summary>
-    ''' Exposes the applicant's teacher as a lookup item for the picker. It is read from the
-    ''' record's CoreTeacher when ItemModel exists and otherwise from the lookup view model. It is
-    ''' Nothing when neither has a teacher.
-    ''' </summary>
-    <LookupProperty(Lookup:="") _
-    >
-    Public Overrides Property TeacherID_TeacherLK() As TeacherViewModel
-        Get
-            Dim m_LK As TeacherViewModel
-            ' Design surfaces get an empty TeacherViewModel instead of Nothing, so bindings have
-            ' an object to read.
-            If IsDesignMode = True Then
-                Return New TeacherViewModel
-            End If
-
-            If ItemModel IsNot Nothing Then
-                Dim x As TeacherModel = CType(Me.ItemModel, TuitionApplicantModel).CoreTeacher
-                ' An ItemModel without a loaded teacher yields Nothing; the lookup view model is
-                ' not consulted in that case.
-                If x IsNot Nothing Then
-                    ' The lookup item is keyed on the teacher's ID and displays TeacherName.
-                    m_LK = CType(Me.CreateLookupItem(Of TeacherViewModel)(x, TeacherModel.IDProperty, TeacherModel.TeacherNameProperty), TeacherViewModel)
-                End If
-
-                'THIS FULLY EMPOWERS 'LAZY LOADING'
-            ElseIf CType(Me.LKTuitionApplicantViewModel, ModelViewModel) IsNot Nothing Then
-                'use the underlying lookup
-                m_LK = Me.LKTuitionApplicantViewModel.TeacherID_TeacherLK
-                ChangePropertyValue(m_LK, Me.LKTuitionApplicantViewModel.TeacherID_TeacherLK, NameOf(TeacherID_TeacherLK))
-            End If
-
-            Return m_LK
-
-        End Get
-        Set(value As TeacherViewModel)
-            If Me.ItemModel IsNot Nothing Then
-                ' The old model is captured before the assignment below replaces CoreTeacher, so
-                ' PropertyModified can report the previous teacher.
-                Dim m_OldLKModel As TeacherModel = CType(Me.ItemModel, TuitionApplicantModel).CoreTeacher
-                Dim m_OldLKID As Guid? = TeacherID
-                ' The record holds the teacher's underlying model, not the view model, and Nothing
-                ' clears the teacher.
-                CType(Me.ItemModel, TuitionApplicantModel).CoreTeacher = If(value Is Nothing, Nothing, value.ItemModel)
-                If ChangePropertyValue(CType(Me.ItemModel, TuitionApplicantModel).CoreTeacher, value?.ItemModel, NameOf(TeacherID_TeacherLK)) = True Then
-                    ' TeacherID and its visibility are raised along with the lookup so that
-                    ' bindings on the ID re-read after the teacher object changes.
-                    RaisePropertyChanged(NameOf(TeacherID))
-                    RaisePropertyChanged(NameOf(TeacherID_Visible))
-                    RaisePropertyChanged(NameOf(TeacherID_TeacherLK))
-                End If
-                Me.ItemModel.MarkAsModified()
-                If Me.Attached = True Then Me.ParentCollection.Modified = True
-                Me.Modified = True
-                ' The change is logged with the old and new model objects rather than with their
-                ' IDs.
-                PropertyModified(m_OldLKModel, CType(Me.ItemModel, TuitionApplicantModel).CoreTeacher, NameOf(TeacherID_TeacherLK))
-            End If
-        End Set
-    End Property
 
 
     ''' <summary>

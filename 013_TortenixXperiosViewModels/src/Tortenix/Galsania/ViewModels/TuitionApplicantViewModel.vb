@@ -4,7 +4,7 @@ Imports Tortenix.Galsania.Models
 Imports Microsoft.Data.Sqlite
 Imports Tortenix.Galsania.Core
 
-Namespace Global.Tortenix.Galsania.ViewModels
+Namespace Global.Tortenix.Xperios.ViewModels
 
 Partial Public Class TuitionApplicantViewModel
     Inherits PupilActivityViewModel

@@ -4,7 +4,7 @@ Imports Tortenix.Galsania.DataProxy.Core
 Imports Tortenix.Galsania.Models
 Imports Tortenix.Galsania.Core.TortenixCoreEnums
 
-Namespace Global.Tortenix.Galsania.ViewModels
+Namespace Global.Tortenix.Xperios.ViewModels
     Public Class UserGroupRightNode
         Inherits BaseViewModel
 
