@@ -14,6 +14,10 @@ Public Class DatabaseUpdateMessage
         ProgressMessage = 2
         <EnumMember()>
         DetailMessage = 3
+        ' The names the V4 dashboard's database update form uses, as aliases.
+        Stage = StageChange
+        ProcessMessage = ProgressMessage
+        Detail = DetailMessage
     End Enum
 
     <DataMember()>

@@ -20,7 +20,7 @@ Public Class ErrorLog
     ''' Every failure, including one while building the record, is swallowed, so logging can
     ''' never raise a new error in the caller.
     ''' </summary>
-    Public Shared Sub LogException(ConnectionKey As ConnectionContext, ExceptionToLog As Exception, UserID As Guid?)
+    Public Shared Sub LogException(ConnectionKey As ConnectionContext, ExceptionToLog As Exception, Optional UserID As Guid? = Nothing)
         Try
             Dim tblErrorLog As New Models.tblErrorLog(ExceptionToLog, UserID)
             Using ErrorLog As New ErrorLog(ConnectionKey)

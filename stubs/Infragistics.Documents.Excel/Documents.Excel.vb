@@ -9,6 +9,7 @@ Namespace Infragistics.Documents.Excel
     Public Enum WorkbookFormat
         Excel97To2003 = 0
         Excel2007
+        StrictOpenXml
     End Enum
 
     Partial Public Class WorksheetCell

@@ -216,6 +216,15 @@ Namespace Infragistics.Controls.Schedules
                 DisplayDateEnd = value
             End Set
         End Property
+
+        ''' <summary>Raised with the dates added to and removed from the selection.</summary>
+        Public Shadows Event SelectedDatesChanged As EventHandler(Of Infragistics.Controls.Editors.SelectedDatesChangedEventArgs)
+
+        Protected Overrides Sub OnSelectedDatesChanged(e As System.Windows.Controls.SelectionChangedEventArgs)
+            MyBase.OnSelectedDatesChanged(e)
+            RaiseEvent SelectedDatesChanged(Me, New Infragistics.Controls.Editors.SelectedDatesChangedEventArgs(
+                e.AddedItems.OfType(Of Date)().ToList(), e.RemovedItems.OfType(Of Date)().ToList()))
+        End Sub
     End Class
 
 End Namespace
@@ -258,6 +267,22 @@ Namespace Infragistics.Controls.Schedules.Primitives
 
         Public ReadOnly Property Calendar As System.Globalization.Calendar
         Public ReadOnly Property DateTimeFormat As DateTimeFormatInfo
+    End Class
+
+End Namespace
+
+Namespace Infragistics.Controls.Editors
+
+    Public Class SelectedDatesChangedEventArgs
+        Inherits EventArgs
+
+        Public Sub New(addedDates As IList(Of Date), removedDates As IList(Of Date))
+            Me.AddedDates = addedDates
+            Me.RemovedDates = removedDates
+        End Sub
+
+        Public ReadOnly Property AddedDates As IList(Of Date)
+        Public ReadOnly Property RemovedDates As IList(Of Date)
     End Class
 
 End Namespace

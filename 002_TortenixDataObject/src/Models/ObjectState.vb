@@ -9,6 +9,8 @@ Namespace Models
         Added = 2
         Modified = 4
         Deleted = 8
+        ' A new record, as the dashboard's allocation form names it.
+        [New] = Added
     End Enum
 
 End Namespace

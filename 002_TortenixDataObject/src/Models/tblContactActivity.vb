@@ -34,6 +34,27 @@ Namespace Models
             LetterReceived = 9
             EnableLiveTeacherAccessEmail = 10
             EnableLiveParentAccessEmail = 11
+            ' The names the dashboard's activity screens use, as aliases.
+            DebtorLetter = DebtorsLetter
+            Email = EmailSent
+            OutgoingEmail = EmailSent
+            IncomingEmail = EmailReceived
+            Telephone = PhoneCall
+            OutgoingCall = PhoneCall
+            TelephoneReceived = PhoneCallReceived
+            IncomingCall = PhoneCallReceived
+            SMS = TextSent
+            OutgoingText = TextSent
+            SMSReceived = TextReceived
+            IncomingText = TextReceived
+            Letter = LetterSent
+            OutgoingLetter = LetterSent
+            IncomingLetter = LetterReceived
+            ' Kinds the dashboard shows but that nothing in the program records; their stored codes
+            ' are not known, so they take codes of their own.
+            OutboundBulkEmail = 20
+            InboundBulkEmail = 21
+            Subject = 22
         End Enum
 
         ''' <summary>

@@ -1058,6 +1058,8 @@ Public Class tblResource
         OnHireToGroup
         OnHireToTeacher
         OnHireToOrganisation
+        ' A resource sent to repair, as the dashboard's resource form names it.
+        OutOfService = InRepair
     End Enum
 
 #End Region
