@@ -37,7 +37,7 @@ Public Class DashboardMgr
                         ' "test" needs both settings: the connector release level and the data
                         ' manager instance.
                         ConnectorSharedData.ReleaseLevel = "T"
-                        ProxyHelper.DataMgrInstance = DataMgrInstanceEnum.Test
+                        ProxyHelper.DataMgrInstance = Tortenix.Xperios.Core.DataEnums.DataMgrInstanceEnum.Test
                 End Select
             Catch ex As Exception
                 CoreFunctions.ShowErrorMessage("Invalid Startup Parameter " & P, "Check Parameters")

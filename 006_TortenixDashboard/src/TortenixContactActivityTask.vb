@@ -120,7 +120,7 @@ Public Class TortenixContactActivityTask
 
     Private Sub dgContactActivity_ClickCellButton(sender As Object, e As CellEventArgs) Handles dgContactActivity.ClickCellButton
         If e.Cell.Column.Key = "Annotation" Then
-            If e.Cell.Row.Cells("ContactActivityType").Value = DataObject.ContactActivityTypeEnum.SMS OrElse e.Cell.Row.Cells("ContactActivityType").Value = DataObject.ContactActivityTypeEnum.DebtorLetter Then
+            If e.Cell.Row.Cells("ContactActivityType").Value = DataObject.Models.tblContactActivity.ContactActivityTypeEnum.SMS OrElse e.Cell.Row.Cells("ContactActivityType").Value = DataObject.Models.tblContactActivity.ContactActivityTypeEnum.DebtorLetter Then
                 CoreFunctions.ShowMessage("Annotations cannot be added for text messages or debtors letters", "Annotation")
             Else
                 Try
@@ -143,7 +143,7 @@ Public Class TortenixContactActivityTask
                 RaiseEvent NoteAddedOrChanged()
             End If
         Else
-            If e.Cell.Row.Cells("ContactActivityType").Value = DataObject.ContactActivityTypeEnum.SMS OrElse e.Cell.Row.Cells("ContactActivityType").Value = DataObject.ContactActivityTypeEnum.DebtorLetter Then
+            If e.Cell.Row.Cells("ContactActivityType").Value = DataObject.Models.tblContactActivity.ContactActivityTypeEnum.SMS OrElse e.Cell.Row.Cells("ContactActivityType").Value = DataObject.Models.tblContactActivity.ContactActivityTypeEnum.DebtorLetter Then
                 CoreFunctions.ShowMessage("Annotations cannot be added for text messages or debtors letters", "Annotation")
             Else
                 Try

@@ -1,7 +1,6 @@
 Partial Public Class TortenixLedger
     Inherits System.Windows.Forms.UserControl
 
-    Private Property Allocated As Double
 
     Public Function CalculateBalances() As LedgerBalances
         Dim balances As LedgerBalances = New LedgerBalances

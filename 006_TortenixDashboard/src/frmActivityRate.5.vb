@@ -73,4 +73,61 @@ Partial Public Class frmActivityRate
         End If
     End Sub
 
+    ''' <summary>
+    ''' Only a new charge offers the charge-for option. Teacher charges have a separate group duration;
+    ''' pupil charges use one duration for pupil and group, as Populate shows them.
+    ''' </summary>
+    Private Sub optChargeFor_ValueChanged(sender As Object, e As EventArgs) Handles optChargeFor.ValueChanged
+        Select Case CStr(optChargeFor.Value)
+            Case "T"
+                Me.txtPupilGroupDuration.Visible = True
+                Me.lblPupilGroupDuration.Visible = True
+                lblPupilDuration.Text = "Duration Per Pupil"
+            Case "P"
+                Me.txtPupilGroupDuration.Visible = False
+                Me.lblPupilGroupDuration.Visible = False
+                lblPupilDuration.Text = "Duration Per Pupil/Group"
+        End Select
+        Me.Modified = True
+    End Sub
+
+    ''' <summary>
+    ''' Only the editor of the chosen discount type ("P" percentage, "V" value) can be filled; "N" has none.
+    ''' </summary>
+    Private Sub optMultiDiscount_ValueChanged(sender As Object, e As EventArgs) Handles optMultiDiscount.ValueChanged
+        txtMultiDiscPercentage.Enabled = (CStr(optMultiDiscount.Value) = "P")
+        txtMultiDiscValue.Enabled = (CStr(optMultiDiscount.Value) = "V")
+        Me.Modified = True
+    End Sub
+
+    Private Sub dgActivityRateCharge_AfterCellUpdate(sender As Object, e As Infragistics.Win.UltraWinGrid.CellEventArgs)
+        Me.Modified = True
+    End Sub
+
+    Private Sub dgActivityRateCharge_AfterRowsDeleted(sender As Object, e As EventArgs) Handles dgActivityRateCharge.AfterRowsDeleted
+        Me.Modified = True
+    End Sub
+
+    ''' <summary>
+    ''' A value the grid can't take is reported in the card's own message, in place of the grid's.
+    ''' </summary>
+    Private Sub dgActivityRateCharge_Error(sender As Object, e As Infragistics.Win.UltraWinGrid.ErrorEventArgs) Handles dgActivityRateCharge.Error
+        e.Cancel = True
+        ShowErrorMessage(e.ErrorText, "Charge")
+    End Sub
+
+    ''' <summary>
+    ''' A right-click activates the charge under the pointer, so the popup's commands act on it.
+    ''' </summary>
+    Private Sub dgActivityRateCharge_MouseClick(sender As Object, e As MouseEventArgs) Handles dgActivityRateCharge.MouseClick
+        If e.Button = Windows.Forms.MouseButtons.Right Then
+            Dim element As Infragistics.Win.UIElement = dgActivityRateCharge.DisplayLayout.UIElement.ElementFromPoint(New System.Drawing.Point(e.X, e.Y))
+            If element IsNot Nothing Then
+                Dim row As UltraGridRow = DirectCast(element.GetContext(GetType(UltraGridRow)), UltraGridRow)
+                If row IsNot Nothing Then row.Activate()
+                ShowPopupMenu("ActivityRateCharge_PopupMenuActivityRateCharge")
+            End If
+        End If
+    End Sub
+
 End Class

@@ -131,6 +131,23 @@ Partial Public Class frmDatabaseSetupWizard
         End If
     End Sub
 
+    ''' <summary>
+    ''' On the first provision type tab the check box stands for the school terms choice, as the
+    ''' radio button does on the second: ticked, the terms are shown and generated.
+    ''' </summary>
+    Private Sub chkSchoolTerms_CheckedChanged(sender As Object, e As EventArgs) Handles chkSchoolTerms.CheckedChanged
+        If chkSchoolTerms.Checked Then
+            lblNumberOfTerms.Visible = True
+            txtNumberOfTerms.Visible = True
+            dgProvisionPeriods.Visible = True
+            ResetTerms()
+        Else
+            lblNumberOfTerms.Visible = False
+            txtNumberOfTerms.Visible = False
+            dgProvisionPeriods.Visible = False
+        End If
+    End Sub
+
     Private Sub btnHeaderLogo_Click(sender As Object, e As EventArgs) Handles btnHeaderLogo.Click
         Dim dg As New frmGetImage(False)
         Dim result As DialogResult = dg.Display("Header Logo", pbxHeaderLogo.Image)

@@ -51,4 +51,35 @@ Partial Public Class frmParameterPortal
     ''' Code that reads its members before the record is loaded gets a NullReferenceException.
     ''' </summary>
     Private m_tblParameterPortal As DataObject.Models.tblParameterPortal
+
+    ''' <summary>
+    ''' The logo buttons work as the setup wizard's do: a picked image replaces the logo, Delete
+    ''' clears it; either change marks the parameters modified.
+    ''' </summary>
+    Private Sub btnHeaderLogo_Click(sender As Object, e As EventArgs) Handles btnHeaderLogo.Click
+        Dim dg As New frmGetImage(False)
+        Dim result As DialogResult = dg.Display("Header Logo", pbxHeaderLogo.Image)
+        ' On cancel the current logo is kept.
+        If result <> Windows.Forms.DialogResult.OK Then Exit Sub
+        pbxHeaderLogo.Image = dg.GetImage()
+        Modified = True
+    End Sub
+
+    Private Sub btnDeleteHeaderLogo_Click(sender As Object, e As EventArgs) Handles btnDeleteHeaderLogo.Click
+        pbxHeaderLogo.Image = Nothing
+        Modified = True
+    End Sub
+
+    Private Sub btnFooterLogo_Click(sender As Object, e As EventArgs) Handles btnFooterLogo.Click
+        Dim dg As New frmGetImage(False)
+        Dim result As DialogResult = dg.Display("Footer Logo", pbxFooterLogo.Image)
+        If result <> Windows.Forms.DialogResult.OK Then Exit Sub
+        pbxFooterLogo.Image = dg.GetImage()
+        Modified = True
+    End Sub
+
+    Private Sub btnDeleteFooterLogo_Click(sender As Object, e As EventArgs) Handles btnDeleteFooterLogo.Click
+        pbxFooterLogo.Image = Nothing
+        Modified = True
+    End Sub
 End Class

@@ -1,0 +1,214 @@
+Imports Tortenix.DataObject
+Imports Tortenix.DataObject.Models
+Imports Tortenix.CoreV4
+
+''' <summary>
+''' Record card for banks: the banks that money is paid into, with the account held at each.
+''' A contact's ID opens the card too: with no such record yet, a new one is built round that
+''' contact and the first save makes it.
+''' </summary>
+Public Class frmBank
+
+    Private tblBank As tblBank
+
+    ''' <summary>Raised after a save, so a contact card that opened this one reloads its roles.</summary>
+    Public Event UpdateContact()
+
+    ''' <summary>
+    ''' True when the ID matched a contact but no record, so the first save creates the record.
+    ''' </summary>
+    Private ConvertFromContact As Boolean
+
+    Protected Overrides Sub SetFunctionKey()
+        m_FunctionKey = "Bank"
+    End Sub
+
+    Sub New()
+
+        ' This call is required by the Windows Form Designer.
+        InitializeComponent()
+
+        'Prepare the communications menu items
+        DefineCommunicationAndExtractMenuItems("{ContactName}", "Banks", Common.PluginDefinition.GetCommunicationInfo("tblBank"))
+
+        'Add any changes event handlers here.
+        AddHandler txtName.Modified, AddressOf FormDataChanged
+        AddHandler txtAddress.Modified, AddressOf FormDataChanged
+        AddHandler txtLandLine1.TextChanged, AddressOf FormDataChanged
+        AddHandler txtMobile1.TextChanged, AddressOf FormDataChanged
+        AddHandler txtEmail.TextChanged, AddressOf FormDataChanged
+        AddHandler txtBankAccName.TextChanged, AddressOf FormDataChanged
+        AddHandler txtBankSort.TextChanged, AddressOf FormDataChanged
+        AddHandler txtBankAcc.TextChanged, AddressOf FormDataChanged
+        AddHandler rtfNotes.ValueChanged, AddressOf FormDataChanged
+
+        Me.ActiveControl = txtName
+    End Sub
+
+    Public Overrides Function Populate(ByVal DisplayType As formDisplayType, ByVal ID As System.Guid) As Guid
+        Me.txtName.Focus()
+        Me.CurDisplayType = DisplayType
+
+        If ID = Guid.Empty Then
+            tblBank = New tblBank
+            tblBank.tblContact.Individual = False
+            Me.Exists = False
+            Me.ConvertFromContact = False
+            PadlockExtender1.SetEnablePadlock(Me.txtName, CoreV4.EnableType.Enabled)
+        Else
+            Try
+                SyncLookupView(ID)
+
+                Using proxy As New Bank(Common.ConnectionKey)
+                    tblBank = proxy.GetBank(ID)
+                End Using
+
+                ' No record for the ID means the ID is a contact's: a new record is built round it.
+                If tblBank Is Nothing Then
+                    tblBank = New tblBank
+                    ConvertFromContact = True
+                Else
+                    ConvertFromContact = False
+                End If
+
+                If ConvertFromContact OrElse tblBank.tblContact Is Nothing Then
+                    Using objContact As New Contact(CoreV4.Common.ConnectionKey)
+                        tblBank.tblContact = objContact.GetContact(ID)
+                    End Using
+                End If
+
+                Me.Exists = True
+                PadlockExtender1.SetEnablePadlock(Me.txtName, CoreV4.EnableType.DoNotChange)
+
+            Catch ex As Exception
+                CoreV4.CoreFunctions.ShowErrorMessage(ex.Message, "Bank")
+                Return Nothing
+            End Try
+        End If
+
+        If tblBank Is Nothing OrElse tblBank.tblContact Is Nothing Then
+            tblBank = New tblBank
+            tblBank.tblContact.Individual = False
+            Me.Exists = False
+            Me.ConvertFromContact = False
+        End If
+        ID = tblBank.Bank
+
+        Me.RecordCardDTO = tblBank
+
+        DisplayData()
+
+        Return ID
+    End Function
+
+    Private Sub FormDataChanged(ByVal sender As Object, ByVal e As EventArgs)
+        Me.Modified = True
+    End Sub
+
+    Public Overrides Function ValidateData() As String
+        Using proxy As New Bank(CoreV4.Common.ConnectionKey)
+            Return proxy.ValidateBank(tblBank)
+        End Using
+    End Function
+
+    Public Overrides Function UpdateOK() As Boolean
+        Try
+            If Me.CurDisplayType = formDisplayType.Searching AndAlso tblBank.ChangeTracker.State <> ObjectState.Deleted Then
+                Dim tmpLookup As dtoBankLookup
+                If Exists AndAlso Not ConvertFromContact Then
+                    tmpLookup = CType(LKbm.Current, dtoBankLookup)
+                Else
+                    tmpLookup = New dtoBankLookup
+                    LKView.Add(tmpLookup)
+                End If
+
+                tmpLookup.ID = tblBank.Bank
+                tmpLookup.ContactName = tblBank.tblContact.ContactName
+                tmpLookup.BankAccName = tblBank.BankAccName
+                tmpLookup.TelNo = tblBank.tblContact.LandLine1
+                tmpLookup.BankAcc = tblBank.BankAcc
+                LKbm.Position += 1
+                LKbm.Position -= 1
+            End If
+
+            Using proxy As New Bank(Common.ConnectionKey)
+                proxy.UpdateBank(UpdateContext, tblBank)
+            End Using
+
+            ' Raised only after a successful save.
+            RaiseEvent UpdateContact()
+
+            ConvertFromContact = False
+            Modified = False
+            Return True
+
+        Catch ex As Exception
+            CoreV4.CoreFunctions.ShowErrorMessage(ex.Message, "Update Error")
+            Return False
+        End Try
+    End Function
+
+    Private Sub DisplayData()
+        With tblBank.tblContact
+            Me.txtName.Individual = .Individual
+            If .Individual Then
+                Me.txtName.Populate(.Title, .FirstName, .MiddleName, .LastName)
+            Else
+                Me.txtName.Text = .ContactName
+            End If
+            Me.txtAddress.Populate(.AddressLine1, .AddressLine2, .Town, .County, .Country, .PostCode)
+            txtLandLine1.Text = .LandLine1
+            txtMobile1.Text = .Mobile1
+            txtEmail.Text = .Email
+            rtfNotes.RTFText = .Notes
+        End With
+        txtBankAccName.Text = tblBank.BankAccName
+        txtBankSort.Text = tblBank.BankSort
+        txtBankAcc.Text = tblBank.BankAcc
+
+        ' A card converted from a contact counts as unsaved.
+        Modified = ConvertFromContact
+    End Sub
+
+    Public Overrides Sub UpdateData()
+        With tblBank.tblContact
+            If .Individual Then
+                .Title = txtName.Title
+                .FirstName = txtName.FirstName
+                .MiddleName = txtName.MiddleName
+                .LastName = txtName.LastName
+            Else
+                .ContactName = txtName.Text
+            End If
+            .AddressLine1 = txtAddress.AddressLine1
+            .AddressLine2 = txtAddress.AddressLine2
+            .Town = txtAddress.Town
+            .County = txtAddress.County
+            .Country = txtAddress.Country
+            .PostCode = txtAddress.PostCode
+            .LandLine1 = txtLandLine1.Text
+            .Mobile1 = txtMobile1.Text
+            .Email = txtEmail.Text
+            .Notes = rtfNotes.RTFText
+        End With
+        tblBank.BankAccName = txtBankAccName.Text
+        tblBank.BankSort = txtBankSort.Text
+        tblBank.BankAcc = txtBankAcc.Text
+    End Sub
+
+    Private Sub frm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        InitialiseFunction()
+
+        'Mark as modified if we popuated from contact
+        Me.Modified = ConvertFromContact
+    End Sub
+
+    Private Sub txtLandLine1_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtLandLine1.Validating
+        If Not CoreFunctions.ValidHomeTelNoCheck(txtLandLine1.Text) Then e.Cancel = True
+    End Sub
+
+    Private Sub txtMobile1_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtMobile1.Validating
+        If Not CoreFunctions.ValidMobTelNoCheck(txtMobile1.Text) Then e.Cancel = True
+    End Sub
+
+End Class

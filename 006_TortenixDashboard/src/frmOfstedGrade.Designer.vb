@@ -1,0 +1,84 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmOfstedGrade
+    Inherits Tortenix.Dashboard.frmRecordCardBase
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            If Not (components Is Nothing) Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+    Friend WithEvents lblOfstedGradeDsc As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents txtOfstedGradeDsc As Infragistics.Win.UltraWinEditors.UltraTextEditor
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim Appearance1 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance()
+        Dim UltraToolTipInfo1 As Infragistics.Win.UltraWinToolTip.UltraToolTipInfo = New Infragistics.Win.UltraWinToolTip.UltraToolTipInfo("Type the ofsted grade.", Infragistics.Win.ToolTipImage.[Default], "Ofsted Grades", Infragistics.Win.DefaultableBoolean.[Default])
+        Me.lblOfstedGradeDsc = New Infragistics.Win.Misc.UltraLabel
+        Me.txtOfstedGradeDsc = New Infragistics.Win.UltraWinEditors.UltraTextEditor
+        Me.frmBase_Fill_Panel.SuspendLayout()
+        CType(Me.InboxControlStyler1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtOfstedGradeDsc, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'frmBase_Fill_Panel
+        '
+        Me.frmBase_Fill_Panel.Controls.Add(Me.lblOfstedGradeDsc)
+        Me.frmBase_Fill_Panel.Controls.Add(Me.txtOfstedGradeDsc)
+        Me.frmBase_Fill_Panel.Size = New System.Drawing.Size(677, 82)
+        Me.InboxControlStyler1.SetStyleSettings(Me.frmBase_Fill_Panel, New Infragistics.Win.AppStyling.Runtime.InboxControlStyleSettings("", Infragistics.Win.DefaultableBoolean.[Default]))
+        '
+        'UltraToolTipManager1
+        '
+        Me.UltraToolTipManager1.DisplayStyle = Infragistics.Win.ToolTipDisplayStyle.Office2007
+        Me.UltraToolTipManager1.ToolTipTitle = "Ofsted Grade"
+        '
+        'lblOfstedGradeDsc
+        '
+        Appearance1.TextHAlignAsString = "Right"
+        Appearance1.TextVAlignAsString = "Middle"
+        Me.lblOfstedGradeDsc.Appearance = Appearance1
+        Me.lblOfstedGradeDsc.Location = New System.Drawing.Point(9, 35)
+        Me.lblOfstedGradeDsc.Name = "lblOfstedGradeDsc"
+        Me.lblOfstedGradeDsc.Size = New System.Drawing.Size(140, 23)
+        Me.lblOfstedGradeDsc.TabIndex = 10
+        Me.lblOfstedGradeDsc.Text = "Ofsted Grade:"
+        '
+        'txtOfstedGradeDsc
+        '
+        Me.txtOfstedGradeDsc.Location = New System.Drawing.Point(155, 35)
+        Me.txtOfstedGradeDsc.MaxLength = 50
+        Me.txtOfstedGradeDsc.Size = New System.Drawing.Size(211, 21)
+        Me.txtOfstedGradeDsc.Name = "txtOfstedGradeDsc"
+        Me.txtOfstedGradeDsc.TabIndex = 11
+        UltraToolTipInfo1.ToolTipText = "Type the ofsted grade."
+        UltraToolTipInfo1.ToolTipTitle = "Ofsted Grades"
+        Me.UltraToolTipManager1.SetUltraToolTip(Me.txtOfstedGradeDsc, UltraToolTipInfo1)
+        '
+        'frmOfstedGrade
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.ClientSize = New System.Drawing.Size(693, 272)
+        Me.Name = "frmOfstedGrade"
+        Me.InboxControlStyler1.SetStyleSettings(Me, New Infragistics.Win.AppStyling.Runtime.InboxControlStyleSettings("", Infragistics.Win.DefaultableBoolean.[Default]))
+        Me.Text = "Ofsted Grades"
+        Me.frmBase_Fill_Panel.ResumeLayout(False)
+        Me.frmBase_Fill_Panel.PerformLayout()
+        CType(Me.InboxControlStyler1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtOfstedGradeDsc, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+
+    End Sub
+
+End Class

@@ -1,0 +1,84 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmReportTechniqueCategory
+    Inherits Tortenix.Dashboard.frmRecordCardBase
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            If Not (components Is Nothing) Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+    Friend WithEvents lblCategoryDsc As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents txtCategoryDsc As Infragistics.Win.UltraWinEditors.UltraTextEditor
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim Appearance1 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance()
+        Dim UltraToolTipInfo1 As Infragistics.Win.UltraWinToolTip.UltraToolTipInfo = New Infragistics.Win.UltraWinToolTip.UltraToolTipInfo("Type the category.", Infragistics.Win.ToolTipImage.[Default], "Report Technique Categories", Infragistics.Win.DefaultableBoolean.[Default])
+        Me.lblCategoryDsc = New Infragistics.Win.Misc.UltraLabel
+        Me.txtCategoryDsc = New Infragistics.Win.UltraWinEditors.UltraTextEditor
+        Me.frmBase_Fill_Panel.SuspendLayout()
+        CType(Me.InboxControlStyler1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtCategoryDsc, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'frmBase_Fill_Panel
+        '
+        Me.frmBase_Fill_Panel.Controls.Add(Me.lblCategoryDsc)
+        Me.frmBase_Fill_Panel.Controls.Add(Me.txtCategoryDsc)
+        Me.frmBase_Fill_Panel.Size = New System.Drawing.Size(677, 82)
+        Me.InboxControlStyler1.SetStyleSettings(Me.frmBase_Fill_Panel, New Infragistics.Win.AppStyling.Runtime.InboxControlStyleSettings("", Infragistics.Win.DefaultableBoolean.[Default]))
+        '
+        'UltraToolTipManager1
+        '
+        Me.UltraToolTipManager1.DisplayStyle = Infragistics.Win.ToolTipDisplayStyle.Office2007
+        Me.UltraToolTipManager1.ToolTipTitle = "Report Technique Category"
+        '
+        'lblCategoryDsc
+        '
+        Appearance1.TextHAlignAsString = "Right"
+        Appearance1.TextVAlignAsString = "Middle"
+        Me.lblCategoryDsc.Appearance = Appearance1
+        Me.lblCategoryDsc.Location = New System.Drawing.Point(9, 35)
+        Me.lblCategoryDsc.Name = "lblCategoryDsc"
+        Me.lblCategoryDsc.Size = New System.Drawing.Size(140, 23)
+        Me.lblCategoryDsc.TabIndex = 10
+        Me.lblCategoryDsc.Text = "Category:"
+        '
+        'txtCategoryDsc
+        '
+        Me.txtCategoryDsc.Location = New System.Drawing.Point(155, 35)
+        Me.txtCategoryDsc.MaxLength = 50
+        Me.txtCategoryDsc.Size = New System.Drawing.Size(211, 21)
+        Me.txtCategoryDsc.Name = "txtCategoryDsc"
+        Me.txtCategoryDsc.TabIndex = 11
+        UltraToolTipInfo1.ToolTipText = "Type the category."
+        UltraToolTipInfo1.ToolTipTitle = "Report Technique Categories"
+        Me.UltraToolTipManager1.SetUltraToolTip(Me.txtCategoryDsc, UltraToolTipInfo1)
+        '
+        'frmReportTechniqueCategory
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.ClientSize = New System.Drawing.Size(693, 272)
+        Me.Name = "frmReportTechniqueCategory"
+        Me.InboxControlStyler1.SetStyleSettings(Me, New Infragistics.Win.AppStyling.Runtime.InboxControlStyleSettings("", Infragistics.Win.DefaultableBoolean.[Default]))
+        Me.Text = "Report Technique Categories"
+        Me.frmBase_Fill_Panel.ResumeLayout(False)
+        Me.frmBase_Fill_Panel.PerformLayout()
+        CType(Me.InboxControlStyler1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtCategoryDsc, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+
+    End Sub
+
+End Class
