@@ -794,7 +794,7 @@ Partial Public Class AddPupilManagerViewModel
         End If
     End Sub
 
-    Public Sub Refresh()
+    Public Sub Refresh() Implements IDataImportViewModel.Refresh
     End Sub
 
     Private Function SaveTemplateFile() As Boolean

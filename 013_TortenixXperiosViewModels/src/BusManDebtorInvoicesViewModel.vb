@@ -9,7 +9,7 @@ Public Class BusManDebtorInvoicesViewModel : Inherits DialogViewModel
 
 
     Private m_ContactLedgerViewModelCollection As ContactLedgerViewModelCollection
-    Public Property ContactLedgerViewModelCollection As ContactLedgerViewModelCollection
+    Public Property ContactLedgerViewModelCollection As ContactLedgerViewModelCollection Implements IActivityServiceViewModel.ContactLedgerViewModelCollection
         Get
             Return m_ContactLedgerViewModelCollection
         End Get
@@ -19,7 +19,7 @@ Public Class BusManDebtorInvoicesViewModel : Inherits DialogViewModel
     End Property
 
     Private m_DiaryViewModelCollection As DiaryViewModelCollection
-    Public Property DiaryViewModelCollection As DiaryViewModelCollection
+    Public Property DiaryViewModelCollection As DiaryViewModelCollection Implements IActivityServiceViewModel.DiaryViewModelCollection
         Get
             Return m_DiaryViewModelCollection
         End Get
@@ -29,7 +29,7 @@ Public Class BusManDebtorInvoicesViewModel : Inherits DialogViewModel
     End Property
 
     Private m_ContactActivityViewModelCollection As ContactActivityViewModelCollection
-    Public Property ContactActivityViewModelCollection As ContactActivityViewModelCollection
+    Public Property ContactActivityViewModelCollection As ContactActivityViewModelCollection Implements IActivityServiceViewModel.ContactActivityViewModelCollection
         Get
             Return m_ContactActivityViewModelCollection
         End Get
@@ -39,7 +39,7 @@ Public Class BusManDebtorInvoicesViewModel : Inherits DialogViewModel
     End Property
 
     Private m_ActivityPlanViewModelCollection As ActivityPlanViewModelCollection
-    Public Property ActivityPlanViewModelCollection As ActivityPlanViewModelCollection
+    Public Property ActivityPlanViewModelCollection As ActivityPlanViewModelCollection Implements IActivityServiceViewModel.ActivityPlanViewModelCollection
         Get
             Return m_ActivityPlanViewModelCollection
         End Get
@@ -49,7 +49,7 @@ Public Class BusManDebtorInvoicesViewModel : Inherits DialogViewModel
     End Property
 
     Private m_PupilActivityViewModelCollection As PupilActivityViewModelCollection
-    Public Property PupilActivityViewModelCollection As PupilActivityViewModelCollection
+    Public Property PupilActivityViewModelCollection As PupilActivityViewModelCollection Implements IActivityServiceViewModel.PupilActivityViewModelCollection
         Get
             Return m_PupilActivityViewModelCollection
         End Get
@@ -59,7 +59,7 @@ Public Class BusManDebtorInvoicesViewModel : Inherits DialogViewModel
     End Property
 
     Private m_ResourceAssignmentViewModelCollection As ResourceAssignmentViewModelCollection
-    Public Property ResourceAssignmentViewModelCollection As ResourceAssignmentViewModelCollection
+    Public Property ResourceAssignmentViewModelCollection As ResourceAssignmentViewModelCollection Implements IActivityServiceViewModel.ResourceAssignmentViewModelCollection
         Get
             Return m_ResourceAssignmentViewModelCollection
         End Get
@@ -72,25 +72,25 @@ Public Class BusManDebtorInvoicesViewModel : Inherits DialogViewModel
     ''' These fixed answers tell the shared child collections that this dialog is a finance
     ''' view. It is never a schedule, diary or payment schedule host.
     ''' </summary>
-    Public ReadOnly Property IsChildOnScheduleView As Boolean Implements IDiaryViewModel.IsChildOnScheduleView
+    Public ReadOnly Property IsChildOnScheduleView As Boolean Implements IActivityServiceViewModel.IsChildOnScheduleView
         Get
             Return False
         End Get
     End Property
 
-    Public ReadOnly Property IsChildOnDiaryView As Boolean Implements IDiaryViewModel.IsChildOnDiaryView
+    Public ReadOnly Property IsChildOnDiaryView As Boolean Implements IActivityServiceViewModel.IsChildOnDiaryView
         Get
             Return False
         End Get
     End Property
 
-    Public ReadOnly Property IsOnFinanceView As Boolean Implements IFinanceViewModel.IsOnFinanceView
+    Public ReadOnly Property IsOnFinanceView As Boolean Implements IActivityServiceViewModel.IsOnFinanceView
         Get
             Return True
         End Get
     End Property
 
-    Public ReadOnly Property IsOnPaymentScheduleView As Boolean Implements IFinanceViewModel.IsOnPaymentScheduleView
+    Public ReadOnly Property IsOnPaymentScheduleView As Boolean Implements IActivityServiceViewModel.IsOnPaymentScheduleView
         Get
             Return False
         End Get

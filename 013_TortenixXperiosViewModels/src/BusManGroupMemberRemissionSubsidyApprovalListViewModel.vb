@@ -9,7 +9,7 @@ Imports Tortenix.Xperios.Models.ServiceTypeModel
 ''' </summary>
 Public Class BusManGroupMemberRemissionSubsidyApprovalListViewModel : Inherits DialogViewModel : Implements IActivityServiceViewModel
     Private m_ContactLedgerViewModelCollection As ContactLedgerViewModelCollection
-    Public Property ContactLedgerViewModelCollection As ContactLedgerViewModelCollection
+    Public Property ContactLedgerViewModelCollection As ContactLedgerViewModelCollection Implements IActivityServiceViewModel.ContactLedgerViewModelCollection
         Get
             Return m_ContactLedgerViewModelCollection
         End Get
@@ -22,7 +22,7 @@ Public Class BusManGroupMemberRemissionSubsidyApprovalListViewModel : Inherits D
         End Set
     End Property
     Private m_DiaryViewModelCollection As DiaryViewModelCollection
-    Public Property DiaryViewModelCollection As DiaryViewModelCollection
+    Public Property DiaryViewModelCollection As DiaryViewModelCollection Implements IActivityServiceViewModel.DiaryViewModelCollection
         Get
             Return m_DiaryViewModelCollection
         End Get
@@ -33,7 +33,7 @@ Public Class BusManGroupMemberRemissionSubsidyApprovalListViewModel : Inherits D
         End Set
     End Property
     Private m_ContactActivityViewModelCollection As ContactActivityViewModelCollection
-    Public Property ContactActivityViewModelCollection As ContactActivityViewModelCollection
+    Public Property ContactActivityViewModelCollection As ContactActivityViewModelCollection Implements IActivityServiceViewModel.ContactActivityViewModelCollection
         Get
             Return m_ContactActivityViewModelCollection
         End Get
@@ -45,7 +45,7 @@ Public Class BusManGroupMemberRemissionSubsidyApprovalListViewModel : Inherits D
     End Property
 
     Private m_ActivityPlanViewModelCollection As ActivityPlanViewModelCollection
-    Public Property ActivityPlanViewModelCollection As ActivityPlanViewModelCollection
+    Public Property ActivityPlanViewModelCollection As ActivityPlanViewModelCollection Implements IActivityServiceViewModel.ActivityPlanViewModelCollection
         Get
             Return m_ActivityPlanViewModelCollection
         End Get
@@ -57,7 +57,7 @@ Public Class BusManGroupMemberRemissionSubsidyApprovalListViewModel : Inherits D
     End Property
 
     Private m_PupilActivityViewModelCollection As PupilActivityViewModelCollection
-    Public Property PupilActivityViewModelCollection As PupilActivityViewModelCollection
+    Public Property PupilActivityViewModelCollection As PupilActivityViewModelCollection Implements IActivityServiceViewModel.PupilActivityViewModelCollection
         Get
             Return m_PupilActivityViewModelCollection
         End Get
@@ -70,7 +70,7 @@ Public Class BusManGroupMemberRemissionSubsidyApprovalListViewModel : Inherits D
 
 
     Private m_ResourceAssignmentViewModelCollection As ResourceAssignmentViewModelCollection
-    Public Property ResourceAssignmentViewModelCollection As ResourceAssignmentViewModelCollection
+    Public Property ResourceAssignmentViewModelCollection As ResourceAssignmentViewModelCollection Implements IActivityServiceViewModel.ResourceAssignmentViewModelCollection
         Get
             Return m_ResourceAssignmentViewModelCollection
         End Get
@@ -85,14 +85,14 @@ Public Class BusManGroupMemberRemissionSubsidyApprovalListViewModel : Inherits D
     ''' <summary>
     ''' Always False, so this dialog never acts as a schedule, diary or payment schedule child.
     ''' </summary>
-    Public ReadOnly Property IsChildOnScheduleView As Boolean
+    Public ReadOnly Property IsChildOnScheduleView As Boolean Implements IActivityServiceViewModel.IsChildOnScheduleView
         Get
             Return False
         End Get
     End Property
 
 
-    Public ReadOnly Property IsChildOnDiaryView As Boolean
+    Public ReadOnly Property IsChildOnDiaryView As Boolean Implements IActivityServiceViewModel.IsChildOnDiaryView
         Get
             Return False
         End Get
@@ -106,7 +106,7 @@ Public Class BusManGroupMemberRemissionSubsidyApprovalListViewModel : Inherits D
         End Get
     End Property
 
-    Public ReadOnly Property IsOnPaymentScheduleView As Boolean
+    Public ReadOnly Property IsOnPaymentScheduleView As Boolean Implements IActivityServiceViewModel.IsOnPaymentScheduleView
         Get
             Return False
         End Get

@@ -24,7 +24,7 @@ Public Class BusManHireListViewModel
     End Sub
 
 
-    Public Property ContactLedgerViewModelCollection As ContactLedgerViewModelCollection
+    Public Property ContactLedgerViewModelCollection As ContactLedgerViewModelCollection Implements IActivityServiceViewModel.ContactLedgerViewModelCollection
         Get
             Return m_ContactLedgerViewModelCollection
         End Get
@@ -36,7 +36,7 @@ Public Class BusManHireListViewModel
     End Property
 
 
-    Public Property DiaryViewModelCollection As DiaryViewModelCollection
+    Public Property DiaryViewModelCollection As DiaryViewModelCollection Implements IActivityServiceViewModel.DiaryViewModelCollection
         Get
             Return m_DiaryViewModelCollection
         End Get
@@ -47,7 +47,7 @@ Public Class BusManHireListViewModel
         End Set
     End Property
 
-    Public Property ContactActivityViewModelCollection As ContactActivityViewModelCollection
+    Public Property ContactActivityViewModelCollection As ContactActivityViewModelCollection Implements IActivityServiceViewModel.ContactActivityViewModelCollection
         Get
             Return m_ContactActivityViewModelCollection
         End Get
@@ -58,7 +58,7 @@ Public Class BusManHireListViewModel
         End Set
     End Property
 
-    Public Property ActivityPlanViewModelCollection As ActivityPlanViewModelCollection
+    Public Property ActivityPlanViewModelCollection As ActivityPlanViewModelCollection Implements IActivityServiceViewModel.ActivityPlanViewModelCollection
         Get
             Return m_ActivityPlanViewModelCollection
         End Get
@@ -69,7 +69,7 @@ Public Class BusManHireListViewModel
         End Set
     End Property
 
-    Public Property PupilActivityViewModelCollection As PupilActivityViewModelCollection
+    Public Property PupilActivityViewModelCollection As PupilActivityViewModelCollection Implements IActivityServiceViewModel.PupilActivityViewModelCollection
         Get
             Return m_PupilActivityViewModelCollection
         End Get
@@ -80,7 +80,7 @@ Public Class BusManHireListViewModel
         End Set
     End Property
 
-    Public Property ResourceAssignmentViewModelCollection As ResourceAssignmentViewModelCollection
+    Public Property ResourceAssignmentViewModelCollection As ResourceAssignmentViewModelCollection Implements IActivityServiceViewModel.ResourceAssignmentViewModelCollection
         Get
             Return m_ResourceAssignmentViewModelCollection
         End Get

@@ -119,7 +119,7 @@ Public Class BusManHireRemissionSubsidyApprovalListViewModel : Inherits DialogVi
     ''' ChangePropertyValue returns True only when the value changed, so PropertyChanged is
     ''' raised only for a real change. The setters below follow the same rule.
     ''' </summary>
-    Public Property ContactLedgerViewModelCollection As ContactLedgerViewModelCollection
+    Public Property ContactLedgerViewModelCollection As ContactLedgerViewModelCollection Implements IActivityServiceViewModel.ContactLedgerViewModelCollection
         Get
             Return m_ContactLedgerViewModelCollection
         End Get
@@ -130,7 +130,7 @@ Public Class BusManHireRemissionSubsidyApprovalListViewModel : Inherits DialogVi
         End Set
     End Property
 
-    Public Property DiaryViewModelCollection As DiaryViewModelCollection
+    Public Property DiaryViewModelCollection As DiaryViewModelCollection Implements IActivityServiceViewModel.DiaryViewModelCollection
         Get
             Return m_DiaryViewModelCollection
         End Get
@@ -141,7 +141,7 @@ Public Class BusManHireRemissionSubsidyApprovalListViewModel : Inherits DialogVi
         End Set
     End Property
 
-    Public Property ContactActivityViewModelCollection As ContactActivityViewModelCollection
+    Public Property ContactActivityViewModelCollection As ContactActivityViewModelCollection Implements IActivityServiceViewModel.ContactActivityViewModelCollection
         Get
             Return m_ContactActivityViewModelCollection
         End Get
@@ -152,7 +152,7 @@ Public Class BusManHireRemissionSubsidyApprovalListViewModel : Inherits DialogVi
         End Set
     End Property
 
-    Public Property ActivityPlanViewModelCollection As ActivityPlanViewModelCollection
+    Public Property ActivityPlanViewModelCollection As ActivityPlanViewModelCollection Implements IActivityServiceViewModel.ActivityPlanViewModelCollection
         Get
             Return m_ActivityPlanViewModelCollection
         End Get
@@ -162,7 +162,7 @@ Public Class BusManHireRemissionSubsidyApprovalListViewModel : Inherits DialogVi
             End If
         End Set
     End Property
-    Public Property PupilActivityViewModelCollection As PupilActivityViewModelCollection
+    Public Property PupilActivityViewModelCollection As PupilActivityViewModelCollection Implements IActivityServiceViewModel.PupilActivityViewModelCollection
         Get
             Return m_PupilActivityViewModelCollection
         End Get
@@ -174,7 +174,7 @@ Public Class BusManHireRemissionSubsidyApprovalListViewModel : Inherits DialogVi
     End Property
 
 
-    Public Property ResourceAssignmentViewModelCollection As ResourceAssignmentViewModelCollection
+    Public Property ResourceAssignmentViewModelCollection As ResourceAssignmentViewModelCollection Implements IActivityServiceViewModel.ResourceAssignmentViewModelCollection
         Get
             Return m_ResourceAssignmentViewModelCollection
         End Get

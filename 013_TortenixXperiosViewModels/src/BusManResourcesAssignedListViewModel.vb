@@ -20,7 +20,7 @@ Public Class BusManResourcesAssignedListViewModel
 #Region "Object Definition"
 
     Private m_ContactLedgerViewModelCollection As ContactLedgerViewModelCollection
-    Public Property ContactLedgerViewModelCollection As ContactLedgerViewModelCollection
+    Public Property ContactLedgerViewModelCollection As ContactLedgerViewModelCollection Implements IActivityServiceViewModel.ContactLedgerViewModelCollection
         Get
             Return m_ContactLedgerViewModelCollection
         End Get
@@ -34,7 +34,7 @@ Public Class BusManResourcesAssignedListViewModel
     End Property
 
     Private m_DiaryViewModelCollection As DiaryViewModelCollection
-    Public Property DiaryViewModelCollection As DiaryViewModelCollection
+    Public Property DiaryViewModelCollection As DiaryViewModelCollection Implements IActivityServiceViewModel.DiaryViewModelCollection
         Get
             Return m_DiaryViewModelCollection
         End Get
@@ -46,7 +46,7 @@ Public Class BusManResourcesAssignedListViewModel
     End Property
 
     Private m_ContactActivityViewModelCollection As ContactActivityViewModelCollection
-    Public Property ContactActivityViewModelCollection As ContactActivityViewModelCollection
+    Public Property ContactActivityViewModelCollection As ContactActivityViewModelCollection Implements IActivityServiceViewModel.ContactActivityViewModelCollection
         Get
             Return m_ContactActivityViewModelCollection
         End Get
@@ -58,7 +58,7 @@ Public Class BusManResourcesAssignedListViewModel
     End Property
 
     Private m_ActivityPlanViewModelCollection As ActivityPlanViewModelCollection
-    Public Property ActivityPlanViewModelCollection As ActivityPlanViewModelCollection
+    Public Property ActivityPlanViewModelCollection As ActivityPlanViewModelCollection Implements IActivityServiceViewModel.ActivityPlanViewModelCollection
         Get
             Return m_ActivityPlanViewModelCollection
         End Get
@@ -70,7 +70,7 @@ Public Class BusManResourcesAssignedListViewModel
     End Property
 
     Private m_PupilActivityViewModelCollection As PupilActivityViewModelCollection
-    Public Property PupilActivityViewModelCollection As PupilActivityViewModelCollection
+    Public Property PupilActivityViewModelCollection As PupilActivityViewModelCollection Implements IActivityServiceViewModel.PupilActivityViewModelCollection
         Get
             Return m_PupilActivityViewModelCollection
         End Get
@@ -82,7 +82,7 @@ Public Class BusManResourcesAssignedListViewModel
     End Property
 
     Private m_ResourceAssignmentViewModelCollection As ResourceAssignmentViewModelCollection
-    Public Property ResourceAssignmentViewModelCollection As ResourceAssignmentViewModelCollection
+    Public Property ResourceAssignmentViewModelCollection As ResourceAssignmentViewModelCollection Implements IActivityServiceViewModel.ResourceAssignmentViewModelCollection
         Get
             Return m_ResourceAssignmentViewModelCollection
         End Get
@@ -113,7 +113,7 @@ Public Class BusManResourcesAssignedListViewModel
     ''' This depends on PupilActivityViewModelCollection, which exists only after
     ''' InitialiseViewModel. It is False while no list view model is current.
     ''' </summary>
-    Public ReadOnly Property IsOnFinanceView As Boolean
+    Public ReadOnly Property IsOnFinanceView As Boolean Implements IActivityServiceViewModel.IsOnFinanceView
         Get
             Return PupilActivityViewModelCollection.CurrentListViewModel IsNot Nothing AndAlso PupilActivityViewModelCollection.CurrentListViewModel.OnFinanceTab
         End Get

@@ -26,7 +26,7 @@ Public Class BusManResourcesRequiredListViewModel
 
 #Region "Public Properties"
 
-	Public Property ContactLedgerViewModelCollection As ContactLedgerViewModelCollection
+	Public Property ContactLedgerViewModelCollection As ContactLedgerViewModelCollection Implements IActivityServiceViewModel.ContactLedgerViewModelCollection
 		Get
 			Return m_ContactLedgerViewModelCollection
 		End Get
@@ -40,7 +40,7 @@ Public Class BusManResourcesRequiredListViewModel
 		End Set
 	End Property
 
-	Public Property DiaryViewModelCollection As DiaryViewModelCollection
+	Public Property DiaryViewModelCollection As DiaryViewModelCollection Implements IActivityServiceViewModel.DiaryViewModelCollection
 		Get
 			Return m_DiaryViewModelCollection
 		End Get
@@ -52,7 +52,7 @@ Public Class BusManResourcesRequiredListViewModel
 		End Set
 	End Property
 
-	Public Property ContactActivityViewModelCollection As ContactActivityViewModelCollection
+	Public Property ContactActivityViewModelCollection As ContactActivityViewModelCollection Implements IActivityServiceViewModel.ContactActivityViewModelCollection
 		Get
 			Return m_ContactActivityViewModelCollection
 		End Get
@@ -64,7 +64,7 @@ Public Class BusManResourcesRequiredListViewModel
 		End Set
 	End Property
 
-	Public Property ActivityPlanViewModelCollection As ActivityPlanViewModelCollection
+	Public Property ActivityPlanViewModelCollection As ActivityPlanViewModelCollection Implements IActivityServiceViewModel.ActivityPlanViewModelCollection
 		Get
 			Return m_ActivityPlanViewModelCollection
 		End Get
@@ -76,7 +76,7 @@ Public Class BusManResourcesRequiredListViewModel
 		End Set
 	End Property
 
-	Public Property PupilActivityViewModelCollection As PupilActivityViewModelCollection
+	Public Property PupilActivityViewModelCollection As PupilActivityViewModelCollection Implements IActivityServiceViewModel.PupilActivityViewModelCollection
 		Get
 			Return m_PupilActivityViewModelCollection
 		End Get
@@ -88,7 +88,7 @@ Public Class BusManResourcesRequiredListViewModel
 		End Set
 	End Property
 
-	Public Property ResourceAssignmentViewModelCollection As ResourceAssignmentViewModelCollection
+	Public Property ResourceAssignmentViewModelCollection As ResourceAssignmentViewModelCollection Implements IActivityServiceViewModel.ResourceAssignmentViewModelCollection
 		Get
 			Return m_ResourceAssignmentViewModelCollection
 		End Get

@@ -7,7 +7,7 @@ Public Class BusManSLAListViewModel
     '   Private fields holding ViewModels related to SLAEditView, called by same name from InitialiseViewModel
     '
     Private m_ContactLedgerViewModelCollection As ContactLedgerViewModelCollection 'ViewModels related to the FinanceView tab
-    Public Property ContactLedgerViewModelCollection As ContactLedgerViewModelCollection
+    Public Property ContactLedgerViewModelCollection As ContactLedgerViewModelCollection Implements IActivityServiceViewModel.ContactLedgerViewModelCollection
         Get
             Return m_ContactLedgerViewModelCollection
         End Get
@@ -19,7 +19,7 @@ Public Class BusManSLAListViewModel
     End Property
 
     Private m_DiaryViewModelCollection As DiaryViewModelCollection 'Diary
-    Public Property DiaryViewModelCollection As DiaryViewModelCollection
+    Public Property DiaryViewModelCollection As DiaryViewModelCollection Implements IActivityServiceViewModel.DiaryViewModelCollection
         Get
             Return m_DiaryViewModelCollection
         End Get
@@ -30,7 +30,7 @@ Public Class BusManSLAListViewModel
         End Set
     End Property
     Private m_ContactActivityViewModelCollection As ContactActivityViewModelCollection  'Previously called Activity Log or Journal
-    Public Property ContactActivityViewModelCollection As ContactActivityViewModelCollection
+    Public Property ContactActivityViewModelCollection As ContactActivityViewModelCollection Implements IActivityServiceViewModel.ContactActivityViewModelCollection
         Get
             Return m_ContactActivityViewModelCollection
         End Get
@@ -41,7 +41,7 @@ Public Class BusManSLAListViewModel
         End Set
     End Property
     Private m_ActivityPlanViewModelCollection As ActivityPlanViewModelCollection
-    Public Property ActivityPlanViewModelCollection As ActivityPlanViewModelCollection
+    Public Property ActivityPlanViewModelCollection As ActivityPlanViewModelCollection Implements IActivityServiceViewModel.ActivityPlanViewModelCollection
         Get
             Return m_ActivityPlanViewModelCollection
         End Get
@@ -52,7 +52,7 @@ Public Class BusManSLAListViewModel
         End Set
     End Property
     Private m_PupilActivityViewModelCollection As PupilActivityViewModelCollection 'For SAHP Tab
-    Public Property PupilActivityViewModelCollection As PupilActivityViewModelCollection
+    Public Property PupilActivityViewModelCollection As PupilActivityViewModelCollection Implements IActivityServiceViewModel.PupilActivityViewModelCollection
         Get
             Return m_PupilActivityViewModelCollection
         End Get
@@ -65,7 +65,7 @@ Public Class BusManSLAListViewModel
 
 
     Private m_ResourceAssignmentViewModelCollection As ResourceAssignmentViewModelCollection
-    Public Property ResourceAssignmentViewModelCollection As ResourceAssignmentViewModelCollection
+    Public Property ResourceAssignmentViewModelCollection As ResourceAssignmentViewModelCollection Implements IActivityServiceViewModel.ResourceAssignmentViewModelCollection
         Get
             Return m_ResourceAssignmentViewModelCollection
         End Get
@@ -75,18 +75,18 @@ Public Class BusManSLAListViewModel
             End If
         End Set
     End Property
-    Public ReadOnly Property IsChildOnScheduleView As Boolean
+    Public ReadOnly Property IsChildOnScheduleView As Boolean Implements IActivityServiceViewModel.IsChildOnScheduleView
         Get
             Return False
         End Get
     End Property
 
-    Public ReadOnly Property IsChildOnDiaryView As Boolean
+    Public ReadOnly Property IsChildOnDiaryView As Boolean Implements IActivityServiceViewModel.IsChildOnDiaryView
         Get
             Return False
         End Get
     End Property
-    Public ReadOnly Property IsOnFinanceView As Boolean
+    Public ReadOnly Property IsOnFinanceView As Boolean Implements IActivityServiceViewModel.IsOnFinanceView
         Get
             ' Only valid after InitialiseViewModel has created
             ' PupilActivityViewModelCollection; before that this getter throws rather than
@@ -96,7 +96,7 @@ Public Class BusManSLAListViewModel
     End Property
 
     'Schedule View
-    Public ReadOnly Property IsOnPaymentScheduleView As Boolean
+    Public ReadOnly Property IsOnPaymentScheduleView As Boolean Implements IActivityServiceViewModel.IsOnPaymentScheduleView
         Get
             Return False
         End Get

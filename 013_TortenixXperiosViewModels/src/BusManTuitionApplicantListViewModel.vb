@@ -19,7 +19,7 @@ Public Class BusManTuitionApplicantListViewModel
 #Region " Properties "
     'Defined
     Private m_ContactLedgerViewModelCollection As ContactLedgerViewModelCollection
-    Public Property ContactLedgerViewModelCollection As ContactLedgerViewModelCollection
+    Public Property ContactLedgerViewModelCollection As ContactLedgerViewModelCollection Implements IActivityServiceViewModel.ContactLedgerViewModelCollection
         Get
             Return (m_ContactLedgerViewModelCollection)
         End Get
@@ -31,7 +31,7 @@ Public Class BusManTuitionApplicantListViewModel
     End Property
 
     Private m_DiaryViewModelCollection As DiaryViewModelCollection
-    Public Property DiaryViewModelCollection As DiaryViewModelCollection
+    Public Property DiaryViewModelCollection As DiaryViewModelCollection Implements IActivityServiceViewModel.DiaryViewModelCollection
         Get
             Return (m_DiaryViewModelCollection)
         End Get
@@ -43,7 +43,7 @@ Public Class BusManTuitionApplicantListViewModel
     End Property
 
     Private m_ContactActivityViewModelCollection As ContactActivityViewModelCollection
-    Public Property ContactActivityViewModelCollection As ContactActivityViewModelCollection
+    Public Property ContactActivityViewModelCollection As ContactActivityViewModelCollection Implements IActivityServiceViewModel.ContactActivityViewModelCollection
         Get
             Return (m_ContactActivityViewModelCollection)
         End Get
@@ -55,7 +55,7 @@ Public Class BusManTuitionApplicantListViewModel
     End Property
 
     Private m_ActivityPlanViewModelCollection As ActivityPlanViewModelCollection
-    Public Property ActivityPlanViewModelCollection As ActivityPlanViewModelCollection
+    Public Property ActivityPlanViewModelCollection As ActivityPlanViewModelCollection Implements IActivityServiceViewModel.ActivityPlanViewModelCollection
         Get
             Return (m_ActivityPlanViewModelCollection)
         End Get
@@ -67,7 +67,7 @@ Public Class BusManTuitionApplicantListViewModel
     End Property
 
     Private m_PupilActivityViewModelCollection As PupilActivityViewModelCollection
-    Public Property PupilActivityViewModelCollection As PupilActivityViewModelCollection
+    Public Property PupilActivityViewModelCollection As PupilActivityViewModelCollection Implements IActivityServiceViewModel.PupilActivityViewModelCollection
         Get
             Return (m_PupilActivityViewModelCollection)
         End Get
@@ -79,7 +79,7 @@ Public Class BusManTuitionApplicantListViewModel
     End Property
 
     Private m_ResourceAssignmentViewModelCollection As ResourceAssignmentViewModelCollection
-    Public Property ResourceAssignmentViewModelCollection As ResourceAssignmentViewModelCollection
+    Public Property ResourceAssignmentViewModelCollection As ResourceAssignmentViewModelCollection Implements IActivityServiceViewModel.ResourceAssignmentViewModelCollection
         Get
             Return (m_ResourceAssignmentViewModelCollection)
         End Get
@@ -90,20 +90,20 @@ Public Class BusManTuitionApplicantListViewModel
         End Set
     End Property
 
-    Public ReadOnly Property IsChildOnScheduleView As Boolean
+    Public ReadOnly Property IsChildOnScheduleView As Boolean Implements IActivityServiceViewModel.IsChildOnScheduleView
         Get
             Return False
         End Get
     End Property
 
-    Public ReadOnly Property IsChildOnDiaryView As Boolean
+    Public ReadOnly Property IsChildOnDiaryView As Boolean Implements IActivityServiceViewModel.IsChildOnDiaryView
         Get
             Return False
         End Get
     End Property
 
     'New Property for the Finance View
-    Public ReadOnly Property IsOnFinanceView As Boolean
+    Public ReadOnly Property IsOnFinanceView As Boolean Implements IActivityServiceViewModel.IsOnFinanceView
         Get
             ' Needs InitialiseViewModel to have run first. Before that the collection is
             ' Nothing and this getter throws; after it, a missing current row just reads as
@@ -113,7 +113,7 @@ Public Class BusManTuitionApplicantListViewModel
         End Get
     End Property
 
-    Public ReadOnly Property IsOnPaymentScheduleView As Boolean
+    Public ReadOnly Property IsOnPaymentScheduleView As Boolean Implements IActivityServiceViewModel.IsOnPaymentScheduleView
         Get
             Return False
         End Get

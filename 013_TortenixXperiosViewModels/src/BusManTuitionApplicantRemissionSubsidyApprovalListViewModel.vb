@@ -13,7 +13,7 @@ Public Class BusManTuitionApplicantRemissionSubsidyApprovalListViewModel
 
    Private m_ContactLedgerViewModelCollection As ContactLedgerViewModelCollection
 
-   Public Property ContactLedgerViewModelCollection As ContactLedgerViewModelCollection
+   Public Property ContactLedgerViewModelCollection As ContactLedgerViewModelCollection Implements IActivityServiceViewModel.ContactLedgerViewModelCollection
       Get
          Return Me.m_ContactLedgerViewModelCollection
       End Get
@@ -26,7 +26,7 @@ Public Class BusManTuitionApplicantRemissionSubsidyApprovalListViewModel
 
    Private m_DiaryViewModelCollection As DiaryViewModelCollection
 
-   Public Property DiaryViewModelCollection As DiaryViewModelCollection
+   Public Property DiaryViewModelCollection As DiaryViewModelCollection Implements IActivityServiceViewModel.DiaryViewModelCollection
       Get
          Return Me.m_DiaryViewModelCollection
       End Get
@@ -39,7 +39,7 @@ Public Class BusManTuitionApplicantRemissionSubsidyApprovalListViewModel
 
    Private m_ContactActivityViewModelCollection As ContactActivityViewModelCollection
 
-   Public Property ContactActivityViewModelCollection As ContactActivityViewModelCollection
+   Public Property ContactActivityViewModelCollection As ContactActivityViewModelCollection Implements IActivityServiceViewModel.ContactActivityViewModelCollection
       Get
          Return Me.m_ContactActivityViewModelCollection
       End Get
@@ -52,7 +52,7 @@ Public Class BusManTuitionApplicantRemissionSubsidyApprovalListViewModel
 
    Private m_ActivityPlanViewModelCollection As ActivityPlanViewModelCollection
 
-   Public Property ActivityPlanViewModelCollection As ActivityPlanViewModelCollection
+   Public Property ActivityPlanViewModelCollection As ActivityPlanViewModelCollection Implements IActivityServiceViewModel.ActivityPlanViewModelCollection
       Get
          Return Me.m_ActivityPlanViewModelCollection
       End Get
@@ -65,7 +65,7 @@ Public Class BusManTuitionApplicantRemissionSubsidyApprovalListViewModel
 
    Private m_PupilActivityViewModelCollection As PupilActivityViewModelCollection
 
-   Public Property PupilActivityViewModelCollection As PupilActivityViewModelCollection
+   Public Property PupilActivityViewModelCollection As PupilActivityViewModelCollection Implements IActivityServiceViewModel.PupilActivityViewModelCollection
       Get
          Return Me.m_PupilActivityViewModelCollection
       End Get
@@ -78,7 +78,7 @@ Public Class BusManTuitionApplicantRemissionSubsidyApprovalListViewModel
 
    Private m_ResourceAssignmentViewModelCollection As ResourceAssignmentViewModelCollection
 
-   Public Property ResourceAssignmentViewModelCollection As ResourceAssignmentViewModelCollection
+   Public Property ResourceAssignmentViewModelCollection As ResourceAssignmentViewModelCollection Implements IActivityServiceViewModel.ResourceAssignmentViewModelCollection
       Get
          Return Me.m_ResourceAssignmentViewModelCollection
       End Get

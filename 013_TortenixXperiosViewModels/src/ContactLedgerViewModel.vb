@@ -20,7 +20,7 @@ Public MustInherit Class ContactLedgerViewModel
     ''' The DirectCast throws if the owning list is some other collection type. Every lookup
     ''' list and the invoice link depend on this parent.
     ''' </summary>
-    Public ReadOnly Property ParentCollection As ContactLedgerViewModelCollection
+    Public ReadOnly Property ParentCollection As ContactLedgerViewModelCollection Implements IContactLedgerViewModel.ParentCollection
         Get
             Return DirectCast(MyBase.ParentListCollection, ContactLedgerViewModelCollection)
         End Get
@@ -30,13 +30,13 @@ Public MustInherit Class ContactLedgerViewModel
     ''' The DirectCast throws if the underlying item model does not implement
     ''' ILedgerTransactionModel.
     ''' </summary>
-    Public ReadOnly Property LedgerModel() As ILedgerTransactionModel
+    Public ReadOnly Property LedgerModel() As ILedgerTransactionModel Implements IContactLedgerViewModel.LedgerModel
         Get
             Return DirectCast(MyBase.ItemModelBase, ILedgerTransactionModel)
         End Get
     End Property
 
-    Public ReadOnly Property TransTypeAbbrv() As String
+    Public ReadOnly Property TransTypeAbbrv() As String Implements IContactLedgerViewModel.TransTypeAbbrv
         Get
             Dim str As String = ""
             Return DebtorsManager.TransTypeAbbrv(TransType) & str
@@ -294,7 +294,7 @@ Public MustInherit Class ContactLedgerViewModel
         End Get
     End Property
 
-    Public Property AllocatedBaseColour As TortenixCoreEnums.StandardColoursEnum
+    Public Property AllocatedBaseColour As TortenixCoreEnums.StandardColoursEnum Implements IContactLedgerViewModel.AllocatedBaseColour
         Get
             Return m_AllocatedBaseColour
         End Get
@@ -759,6 +759,6 @@ Public MustInherit Class ContactLedgerViewModel
     ''' Each row type supplies its own load, and the reply context reports the outcome to the
     ''' caller.
     ''' </summary>
-    Public MustOverride Function EnsureLedgerItemLoadedAsync() As System.Threading.Tasks.Task(Of ServerReplyContext)
+    Public MustOverride Function EnsureLedgerItemLoadedAsync() As System.Threading.Tasks.Task(Of ServerReplyContext) Implements IContactLedgerViewModel.EnsureLedgerItemLoadedAsync
 
 End Class

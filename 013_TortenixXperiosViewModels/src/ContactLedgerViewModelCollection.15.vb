@@ -12,7 +12,7 @@ Partial Public Class ContactLedgerViewModelCollection
     ''' Loads every drop-down list for the ledger screen one after another, awaiting each before the
     ''' next starts. It returns True even when some lookups fail.
     ''' </summary>
-    Public Overrides Async Function LoadLookupsAsync() As Task(Of Boolean)
+    Public Overrides Async Function LoadLookupsAsync() As Task(Of Boolean) Implements IContactLedgerViewModelCollection.LoadLookupsAsync
         ' This skips all proxy calls once a full pass has finished. The flag is set only at the
         ' end, so an exception partway through leaves it False and the next call reloads every
         ' list. Two calls that overlap before the first one finishes will both run the full load.

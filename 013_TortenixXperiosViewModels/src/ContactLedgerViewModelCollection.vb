@@ -37,7 +37,7 @@ Partial Public Class ContactLedgerViewModelCollection
     ''' <summary>
     ''' Unlike VATCodeLK, this list is not part of IContactLedgerViewModelCollection.
     ''' </summary>
-    Public ReadOnly Property AvailableVATCodeLK As List(Of LKVATCodeViewModel)
+    Public ReadOnly Property AvailableVATCodeLK As List(Of LKVATCodeViewModel) Implements IContactLedgerViewModelCollection.AvailableVATCodeLK
         Get
             ' The Available lists are recomputed through FilterLookup on every read and raise no
             ' change notification of their own. The key string passed in differs for each lookup
@@ -52,7 +52,7 @@ Partial Public Class ContactLedgerViewModelCollection
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Property SubsidyLK As List(Of LKSubsidyViewModel) Implements IContactLedgerViewModelCollection.SubsidyLK
-    Public ReadOnly Property AvailableSubsidyLK As List(Of LKSubsidyViewModel)
+    Public ReadOnly Property AvailableSubsidyLK As List(Of LKSubsidyViewModel) Implements IContactLedgerViewModelCollection.AvailableSubsidyLK
         Get
             Return FilterLookup("Subsidy", SubsidyLK)
         End Get
@@ -64,7 +64,7 @@ Partial Public Class ContactLedgerViewModelCollection
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Property BursaryLK As List(Of LKBursaryViewModel) Implements IContactLedgerViewModelCollection.BursaryLK
-    Public ReadOnly Property AvailableBursaryLK As List(Of LKBursaryViewModel)
+    Public ReadOnly Property AvailableBursaryLK As List(Of LKBursaryViewModel) Implements IContactLedgerViewModelCollection.AvailableBursaryLK
         Get
             Return FilterLookup("Bursary", BursaryLK)
         End Get
@@ -76,7 +76,7 @@ Partial Public Class ContactLedgerViewModelCollection
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Property RemissionLK As List(Of LKRemissionViewModel) Implements IContactLedgerViewModelCollection.RemissionLK
-    Public ReadOnly Property AvailableRemissionLK As List(Of LKRemissionViewModel)
+    Public ReadOnly Property AvailableRemissionLK As List(Of LKRemissionViewModel) Implements IContactLedgerViewModelCollection.AvailableRemissionLK
         Get
             Return FilterLookup("Remission", RemissionLK)
         End Get
@@ -88,7 +88,7 @@ Partial Public Class ContactLedgerViewModelCollection
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Property DiscountCodeLK As List(Of LKDiscountCodeViewModel) Implements IContactLedgerViewModelCollection.DiscountCodeLK
-    Public ReadOnly Property AvailableDiscountCodeLK As List(Of LKDiscountCodeViewModel)
+    Public ReadOnly Property AvailableDiscountCodeLK As List(Of LKDiscountCodeViewModel) Implements IContactLedgerViewModelCollection.AvailableDiscountCodeLK
         Get
             Return FilterLookup("DiscountCode", DiscountCodeLK)
         End Get
@@ -100,7 +100,7 @@ Partial Public Class ContactLedgerViewModelCollection
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Property LedgerCodeLK As List(Of LKLedgerCodeViewModel) Implements IContactLedgerViewModelCollection.LedgerCodeLK
-    Public ReadOnly Property AvailableLedgerCodeLK As List(Of LKLedgerCodeViewModel)
+    Public ReadOnly Property AvailableLedgerCodeLK As List(Of LKLedgerCodeViewModel) Implements IContactLedgerViewModelCollection.AvailableLedgerCodeLK
         Get
             Return FilterLookup("LedgerCode", LedgerCodeLK)
         End Get
@@ -112,7 +112,7 @@ Partial Public Class ContactLedgerViewModelCollection
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Property UserLK As List(Of LKUserViewModel) Implements IContactLedgerViewModelCollection.UserLK
-    Public ReadOnly Property AvailableUserLK As List(Of LKUserViewModel)
+    Public ReadOnly Property AvailableUserLK As List(Of LKUserViewModel) Implements IContactLedgerViewModelCollection.AvailableUserLK
         Get
             Return FilterLookup("User", UserLK)
         End Get
@@ -124,7 +124,7 @@ Partial Public Class ContactLedgerViewModelCollection
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Property ServiceTypeLK As List(Of LKServiceTypeViewModel) Implements IContactLedgerViewModelCollection.ServiceTypeLK
-    Public ReadOnly Property AvailableServiceTypeLK As List(Of LKServiceTypeViewModel)
+    Public ReadOnly Property AvailableServiceTypeLK As List(Of LKServiceTypeViewModel) Implements IContactLedgerViewModelCollection.AvailableServiceTypeLK
         Get
             Return FilterLookup("ServiceType", ServiceTypeLK)
         End Get
@@ -136,7 +136,7 @@ Partial Public Class ContactLedgerViewModelCollection
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Property ActivityRateLK As List(Of LKActivityRateViewModel) Implements IContactLedgerViewModelCollection.ActivityRateLK
-    Public ReadOnly Property AvailableActivityRateLK As List(Of LKActivityRateViewModel)
+    Public ReadOnly Property AvailableActivityRateLK As List(Of LKActivityRateViewModel) Implements IContactLedgerViewModelCollection.AvailableActivityRateLK
         Get
             Return FilterLookup("ActivityRate", ActivityRateLK)
         End Get
@@ -148,7 +148,7 @@ Partial Public Class ContactLedgerViewModelCollection
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Property AcademicYearLK As List(Of LKAcademicYearViewModel) Implements IContactLedgerViewModelCollection.AcademicYearLK
-    Public ReadOnly Property AvailableAcademicYearLK As List(Of LKAcademicYearViewModel)
+    Public ReadOnly Property AvailableAcademicYearLK As List(Of LKAcademicYearViewModel) Implements IContactLedgerViewModelCollection.AvailableAcademicYearLK
         Get
             Return FilterLookup("AcademicYear", AcademicYearLK)
         End Get
@@ -160,7 +160,7 @@ Partial Public Class ContactLedgerViewModelCollection
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Property AcademicYearTermLK As List(Of LKAcademicYearTermViewModel) Implements IContactLedgerViewModelCollection.AcademicYearTermLK
-    Public ReadOnly Property AvailableAcademicYearTermLK As List(Of LKAcademicYearTermViewModel)
+    Public ReadOnly Property AvailableAcademicYearTermLK As List(Of LKAcademicYearTermViewModel) Implements IContactLedgerViewModelCollection.AvailableAcademicYearTermLK
         Get
             Return FilterLookup("AcademicYearTerm", AcademicYearTermLK)
         End Get
@@ -172,7 +172,7 @@ Partial Public Class ContactLedgerViewModelCollection
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Property CreditReasonLK As List(Of LKCreditReasonViewModel) Implements IContactLedgerViewModelCollection.CreditReasonLK
-    Public ReadOnly Property AvailableCreditReasonLK As List(Of LKCreditReasonViewModel)
+    Public ReadOnly Property AvailableCreditReasonLK As List(Of LKCreditReasonViewModel) Implements IContactLedgerViewModelCollection.AvailableCreditReasonLK
         Get
             Return FilterLookup("CreditReason", CreditReasonLK)
         End Get

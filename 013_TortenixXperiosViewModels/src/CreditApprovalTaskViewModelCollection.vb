@@ -12,7 +12,7 @@ Public Class CreditApprovalTaskViewModelCollection
 #Region "Properties: Items"
 
     Private m_ContactLedgerViewModelCollection As ContactLedgerViewModelCollection
-    Public Property ContactLedgerViewModelCollection As ContactLedgerViewModelCollection
+    Public Property ContactLedgerViewModelCollection As ContactLedgerViewModelCollection Implements IActivityServiceViewModel.ContactLedgerViewModelCollection
         Get
             Return m_ContactLedgerViewModelCollection
         End Get
@@ -25,7 +25,7 @@ Public Class CreditApprovalTaskViewModelCollection
     End Property
 
     Private m_DiaryViewModelCollection As DiaryViewModelCollection
-    Public Property DiaryViewModelCollection As DiaryViewModelCollection
+    Public Property DiaryViewModelCollection As DiaryViewModelCollection Implements IActivityServiceViewModel.DiaryViewModelCollection
         Get
             Return m_DiaryViewModelCollection
         End Get
@@ -37,7 +37,7 @@ Public Class CreditApprovalTaskViewModelCollection
     End Property
 
     Private m_ContactActivityViewModelCollection As ContactActivityViewModelCollection
-    Public Property ContactActivityViewModelCollection As ContactActivityViewModelCollection
+    Public Property ContactActivityViewModelCollection As ContactActivityViewModelCollection Implements IActivityServiceViewModel.ContactActivityViewModelCollection
         Get
             Return m_ContactActivityViewModelCollection
         End Get
@@ -49,7 +49,7 @@ Public Class CreditApprovalTaskViewModelCollection
     End Property
 
     Private m_ActivityPlanViewModelCollection As ActivityPlanViewModelCollection
-    Public Property ActivityPlanViewModelCollection As ActivityPlanViewModelCollection
+    Public Property ActivityPlanViewModelCollection As ActivityPlanViewModelCollection Implements IActivityServiceViewModel.ActivityPlanViewModelCollection
         Get
             Return m_ActivityPlanViewModelCollection
         End Get
@@ -61,7 +61,7 @@ Public Class CreditApprovalTaskViewModelCollection
     End Property
 
     Private m_PupilActivityViewModelCollection As PupilActivityViewModelCollection
-    Public Property PupilActivityViewModelCollection As PupilActivityViewModelCollection
+    Public Property PupilActivityViewModelCollection As PupilActivityViewModelCollection Implements IActivityServiceViewModel.PupilActivityViewModelCollection
         Get
             Return m_PupilActivityViewModelCollection
         End Get
@@ -73,7 +73,7 @@ Public Class CreditApprovalTaskViewModelCollection
     End Property
 
     Private m_ResourceAssignmentViewModelCollection As ResourceAssignmentViewModelCollection
-    Public Property ResourceAssignmentViewModelCollection As ResourceAssignmentViewModelCollection
+    Public Property ResourceAssignmentViewModelCollection As ResourceAssignmentViewModelCollection Implements IActivityServiceViewModel.ResourceAssignmentViewModelCollection
         Get
             Return m_ResourceAssignmentViewModelCollection
         End Get

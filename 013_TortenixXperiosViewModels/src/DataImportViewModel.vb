@@ -18,7 +18,7 @@ Public Class DataImportViewModel
     Implements IActivityServiceViewModel
     Implements IDataImportViewModel
 
-    Public Property LinkModels As Dictionary(Of String, List(Of IImportLinkedList))
+    Public Property LinkModels As Dictionary(Of String, List(Of IImportLinkedList)) Implements IDataImportViewModel.LinkModels
     Public VatCode As Guid
     Public LedgerCode As Guid
     Private m_AcademicYearViewModel As AcademicYearViewModel
@@ -91,7 +91,7 @@ Public Class DataImportViewModel
     ''' <summary>
     ''' The sheet whose issue details are shown. Setting it to Nothing hides the issues panel.
     ''' </summary>
-    Public Property CurrentSpreadsheetImportViewModel As ISpreadsheetImportViewModel
+    Public Property CurrentSpreadsheetImportViewModel As ISpreadsheetImportViewModel Implements IDataImportViewModel.CurrentSpreadsheetImportViewModel
         Get
             Return m_SpreadsheetImportViewModel
         End Get
@@ -1299,7 +1299,7 @@ Public Class DataImportViewModel
 
     Private m_ContactLedgerViewModelCollection As ContactLedgerViewModelCollection
 
-    Public Property ContactLedgerViewModelCollection As ContactLedgerViewModelCollection
+    Public Property ContactLedgerViewModelCollection As ContactLedgerViewModelCollection Implements IActivityServiceViewModel.ContactLedgerViewModelCollection
         Get
             Return m_ContactLedgerViewModelCollection
         End Get
@@ -1313,7 +1313,7 @@ Public Class DataImportViewModel
 
     Private m_DiaryViewModelCollection As DiaryViewModelCollection
 
-    Public Property DiaryViewModelCollection As DiaryViewModelCollection
+    Public Property DiaryViewModelCollection As DiaryViewModelCollection Implements IActivityServiceViewModel.DiaryViewModelCollection
         Get
             Return m_DiaryViewModelCollection
         End Get
@@ -1326,7 +1326,7 @@ Public Class DataImportViewModel
 
     Private m_ContactActivityViewModelCollection As ContactActivityViewModelCollection
 
-    Public Property ContactActivityViewModelCollection As ContactActivityViewModelCollection
+    Public Property ContactActivityViewModelCollection As ContactActivityViewModelCollection Implements IActivityServiceViewModel.ContactActivityViewModelCollection
         Get
             Return m_ContactActivityViewModelCollection
         End Get
@@ -1339,7 +1339,7 @@ Public Class DataImportViewModel
 
     Private m_ActivityPlanViewModelCollection As ActivityPlanViewModelCollection
 
-    Public Property ActivityPlanViewModelCollection As ActivityPlanViewModelCollection
+    Public Property ActivityPlanViewModelCollection As ActivityPlanViewModelCollection Implements IActivityServiceViewModel.ActivityPlanViewModelCollection
         Get
             Return m_ActivityPlanViewModelCollection
         End Get
@@ -1352,7 +1352,7 @@ Public Class DataImportViewModel
 
     Private m_PupilActivityViewModelCollection As PupilActivityViewModelCollection
 
-    Public Property PupilActivityViewModelCollection As PupilActivityViewModelCollection
+    Public Property PupilActivityViewModelCollection As PupilActivityViewModelCollection Implements IActivityServiceViewModel.PupilActivityViewModelCollection
         Get
             Return m_PupilActivityViewModelCollection
         End Get
@@ -1365,7 +1365,7 @@ Public Class DataImportViewModel
 
     Private m_ResourceAssignmentViewModelCollection As ResourceAssignmentViewModelCollection
 
-    Public Property ResourceAssignmentViewModelCollection As ResourceAssignmentViewModelCollection
+    Public Property ResourceAssignmentViewModelCollection As ResourceAssignmentViewModelCollection Implements IActivityServiceViewModel.ResourceAssignmentViewModelCollection
         Get
             Return m_ResourceAssignmentViewModelCollection
         End Get
@@ -1379,14 +1379,14 @@ Public Class DataImportViewModel
     ''' <summary>
     ''' Always False in this wizard.
     ''' </summary>
-    Public ReadOnly Property IsChildOnScheduleView As Boolean
+    Public ReadOnly Property IsChildOnScheduleView As Boolean Implements IActivityServiceViewModel.IsChildOnScheduleView
         Get
             Return False
         End Get
 
     End Property
 
-    Public ReadOnly Property IsChildOnDiaryView As Boolean
+    Public ReadOnly Property IsChildOnDiaryView As Boolean Implements IActivityServiceViewModel.IsChildOnDiaryView
         Get
             Return False
         End Get
@@ -1397,13 +1397,13 @@ Public Class DataImportViewModel
     ''' Reads PupilActivityViewModelCollection, which the constructor does not set. It must be
     ''' assigned before this property is read.
     ''' </summary>
-    Public ReadOnly Property IsOnFinanceView As Boolean
+    Public ReadOnly Property IsOnFinanceView As Boolean Implements IActivityServiceViewModel.IsOnFinanceView
         Get
             Return PupilActivityViewModelCollection.CurrentListViewModel IsNot Nothing AndAlso PupilActivityViewModelCollection.CurrentListViewModel.OnFinanceTab
         End Get
     End Property
 
-    Public ReadOnly Property IsOnPaymentScheduleView As Boolean
+    Public ReadOnly Property IsOnPaymentScheduleView As Boolean Implements IActivityServiceViewModel.IsOnPaymentScheduleView
         Get
             Return False
         End Get

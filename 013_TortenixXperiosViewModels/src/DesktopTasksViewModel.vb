@@ -15,7 +15,7 @@ Public Class DesktopTasksViewModel
     Private m_ContactLedgerViewModelCollection As Tortenix.Xperios.ViewModels.ContactLedgerViewModelCollection
 
     ''' <summary>ContactLedgerViewModelCollection Property</summary>
-    Public Property ContactLedgerViewModelCollection As Tortenix.Xperios.ViewModels.ContactLedgerViewModelCollection
+    Public Property ContactLedgerViewModelCollection As Tortenix.Xperios.ViewModels.ContactLedgerViewModelCollection Implements IActivityServiceViewModel.ContactLedgerViewModelCollection
         Get
             Return m_ContactLedgerViewModelCollection
         End Get
@@ -36,7 +36,7 @@ Public Class DesktopTasksViewModel
     Private m_DiaryViewModelCollection As Tortenix.Xperios.ViewModels.DiaryViewModelCollection
 
     ''' <summary>DiaryViewModelCollection Property</summary>
-    Public Property DiaryViewModelCollection As Tortenix.Xperios.ViewModels.DiaryViewModelCollection
+    Public Property DiaryViewModelCollection As Tortenix.Xperios.ViewModels.DiaryViewModelCollection Implements IActivityServiceViewModel.DiaryViewModelCollection
         Get
             Return m_DiaryViewModelCollection
         End Get
@@ -54,7 +54,7 @@ Public Class DesktopTasksViewModel
     Private m_ContactActivityViewModelCollection As Tortenix.Xperios.ViewModels.ContactActivityViewModelCollection
 
     ''' <summary>ContactActivityViewModelCollection Property</summary>
-    Public Property ContactActivityViewModelCollection As Tortenix.Xperios.ViewModels.ContactActivityViewModelCollection
+    Public Property ContactActivityViewModelCollection As Tortenix.Xperios.ViewModels.ContactActivityViewModelCollection Implements IActivityServiceViewModel.ContactActivityViewModelCollection
         Get
             Return m_ContactActivityViewModelCollection
         End Get
@@ -73,7 +73,7 @@ Public Class DesktopTasksViewModel
     Private m_ActivityPlanViewModelCollection As Tortenix.Xperios.ViewModels.ActivityPlanViewModelCollection
 
     ''' <summary>ActivityPlanViewModelCollection Property</summary>
-    Public Property ActivityPlanViewModelCollection As Tortenix.Xperios.ViewModels.ActivityPlanViewModelCollection
+    Public Property ActivityPlanViewModelCollection As Tortenix.Xperios.ViewModels.ActivityPlanViewModelCollection Implements IActivityServiceViewModel.ActivityPlanViewModelCollection
         Get
             Return m_ActivityPlanViewModelCollection
         End Get
@@ -92,7 +92,7 @@ Public Class DesktopTasksViewModel
     Private m_PupilActivityViewModelCollection As Tortenix.Xperios.ViewModels.PupilActivityViewModelCollection
 
     ''' <summary>PupilActivityViewModelCollection Property</summary>
-    Public Property PupilActivityViewModelCollection As Tortenix.Xperios.ViewModels.PupilActivityViewModelCollection
+    Public Property PupilActivityViewModelCollection As Tortenix.Xperios.ViewModels.PupilActivityViewModelCollection Implements IActivityServiceViewModel.PupilActivityViewModelCollection
         Get
             Return m_PupilActivityViewModelCollection
         End Get
@@ -109,7 +109,7 @@ Public Class DesktopTasksViewModel
     Private m_ResourceAssignmentViewModelCollection As Tortenix.Xperios.ViewModels.ResourceAssignmentViewModelCollection
 
     ''' <summary>ResourceAssignmentViewModelCollection Property</summary>
-    Public Property ResourceAssignmentViewModelCollection As Tortenix.Xperios.ViewModels.ResourceAssignmentViewModelCollection
+    Public Property ResourceAssignmentViewModelCollection As Tortenix.Xperios.ViewModels.ResourceAssignmentViewModelCollection Implements IActivityServiceViewModel.ResourceAssignmentViewModelCollection
         Get
             Return m_ResourceAssignmentViewModelCollection
         End Get

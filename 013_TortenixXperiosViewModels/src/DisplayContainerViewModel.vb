@@ -25,7 +25,7 @@ Public Class DisplayContainerViewModel
     ''' <summary>
     ''' Provide convenience access used by the XperiosView to control the visibility of the RC Card
     ''' </summary>
-    Public ReadOnly Property RecordCardViewModel As IRecordCardBaseViewModel
+    Public ReadOnly Property RecordCardViewModel As IRecordCardBaseViewModel Implements IContainerViewModel.RecordCardViewModel
         Get
             ' Returns Nothing when there is no main panel or its view model is not a record card,
             ' for example a dialog or report.
@@ -142,7 +142,7 @@ Public Class DisplayContainerViewModel
     ''' Used to support the pop-out menu option as new windows are un-parented so pop out as TopMost and move to where they want it.
     ''' </summary>
     Private m_FlyinPanel As IDisplayPanelViewModel
-    Public Property FlyinPanel As IDisplayPanelViewModel
+    Public Property FlyinPanel As IDisplayPanelViewModel Implements IContainerViewModel.FlyinPanel
         Set(value As IDisplayPanelViewModel)
             If ChangePropertyValue(m_FlyinPanel, value) Then
                 RaisePropertyChanged()
@@ -153,7 +153,7 @@ Public Class DisplayContainerViewModel
         End Get
     End Property
     Private m_FlyinPanelShow As Boolean
-    Public Property FlyinPanelShow As Boolean
+    Public Property FlyinPanelShow As Boolean Implements IContainerViewModel.FlyinPanelShow
         Set(value As Boolean)
             If ChangePropertyValue(m_FlyinPanelShow, value) Then
                 RaisePropertyChanged()
@@ -185,7 +185,7 @@ Public Class DisplayContainerViewModel
     End Property
 
     Private m_IsPopout As Boolean
-    Public Property IsPopout As Boolean
+    Public Property IsPopout As Boolean Implements IContainerViewModel.IsPopout
         Set(value As Boolean)
             If ChangePropertyValue(m_IsPopout, value) Then
                 RaisePropertyChanged()
@@ -318,7 +318,7 @@ Public Class DisplayContainerViewModel
     ''' RecordCard item this container is then refilled with a fresh record card; for any other item
     ''' the console is put in Home mode instead.
     ''' </summary>
-    Public Async Function PopoutViewAsync(MenuItem As MenuItem) As Task
+    Public Async Function PopoutViewAsync(MenuItem As MenuItem) As Task Implements IContainerViewModel.PopoutViewAsync
         Dim NewDisplayContainerViewModel As New DisplayContainerViewModel
 
         With NewDisplayContainerViewModel

@@ -246,7 +246,7 @@ Public Class ExtractDataViewModel
     End Property
 
     Private m_CurrentExportRecord As Integer
-    Public Property CurrentExportRecord As Integer
+    Public Property CurrentExportRecord As Integer Implements IExcelViewModel.CurrentExportRecord
         Get
             Return m_CurrentExportRecord
         End Get
@@ -258,7 +258,7 @@ Public Class ExtractDataViewModel
     End Property
 
     Private m_DataGridUID As String
-    Public Property DataGridUID As String
+    Public Property DataGridUID As String Implements IExcelViewModel.DataGridUID
         Get
             Return m_DataGridUID
         End Get

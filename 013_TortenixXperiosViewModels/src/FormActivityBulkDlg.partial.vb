@@ -42,7 +42,7 @@ Partial Public MustInherit Class PupilActivityViewModel
     ''' Runs its steps only once per instance. Any failed lookup returns early with InvoiceLoaded
     ''' still False, so a later call repeats the whole load.
     ''' </summary>
-    Public Async Function LoadLookupDLInvoiceAsync() As Threading.Tasks.Task(Of ServerReplyContext)
+    Public Async Function LoadLookupDLInvoiceAsync() As Threading.Tasks.Task(Of ServerReplyContext) Implements IPupilActivityViewModel.LoadLookupDLInvoiceAsync
 
         If Not Me.InvoiceLoaded Then
 

@@ -23,7 +23,7 @@ Public Interface IPupilActivityViewModel
     End Enum
 
     Property DisplayMode As DisplayModeEnum
-    ReadOnly Property ParentCollection As IPupilActivityViewModelCollection
+    ReadOnly Property ParentCollection As PupilActivityViewModelCollection
     ReadOnly Property PupilActivityModel As PupilActivityModel
     Property ProcessPupilActivityViewModel As IProcessPupilActivityViewModel
     ReadOnly Property ActivityDsc As String
@@ -180,5 +180,35 @@ Public Interface IPupilActivityViewModel
     ReadOnly Property Term6ActivityFinanceViewModel_Label As String
     ReadOnly Property Term6ActivityFinanceViewModel_Visible As Boolean
     ReadOnly Property Tuition_Header As String
+
+    Property Status As String
+    Property FinishDate As System.Nullable(Of Date)
+    Property PupilID As System.Nullable(Of System.Guid)
+    Property Debtor As System.Nullable(Of Guid)
+    Property Booker As System.Nullable(Of Guid)
+    Property [ServiceType]() As System.Guid
+    Property LeaveReasonInfo As String
+    Property Narrative As String
+    Property AcademicYear As System.Nullable(Of Guid)
+    Property Subsidy As System.Nullable(Of Guid)
+    Property Remission As System.Nullable(Of Guid)
+    Sub RefreshFinancialDisplay()
+    Property DepositInvoiceTransID As System.Nullable(Of Guid)
+    Property InvoiceTransID As System.Nullable(Of System.Guid)
+    Property [Term1InvoiceLineID]() As System.Nullable(Of System.Guid)
+    Property [Term2InvoiceLineID]() As System.Nullable(Of System.Guid)
+    Property [Term3InvoiceLineID]() As System.Nullable(Of System.Guid)
+    Property [Term4InvoiceLineID]() As System.Nullable(Of System.Guid)
+    Property [Term5InvoiceLineID]() As System.Nullable(Of System.Guid)
+    Property [Term6InvoiceLineID]() As System.Nullable(Of System.Guid)
+    Property ActivityPlanType As String
+    Property ChangeRequestDate As System.Nullable(Of Date)
+    Property ChangeRequestInfo As String
+    Property LeaveRequestDate As System.Nullable(Of Date)
+    Property ApplicationDateTime As Date
+    Property ActivityRate As System.Nullable(Of Guid)
+
+    ReadOnly Property LKServiceTypeViewModel As LKServiceTypeViewModel
+    ReadOnly Property ServiceTypeCategory As ServiceTypeModel.ServiceTypeCategoryEnum
 
 End Interface

@@ -12,7 +12,7 @@ Public Class LKAssessmentViewModel
     ''' The model is held in the base class's LKBaseModel, so both names refer to the same
     ''' object.
     ''' </summary>
-    Public Property LKAssessmentModel As LKAssessmentModel
+    Public Property LKAssessmentModel As LKAssessmentModel Implements ILKAssessmentViewModel.LKAssessmentModel
         Get
             Return LKBaseModel
         End Get
@@ -60,7 +60,7 @@ Public Class LKAssessmentViewModel
         End Get
     End Property
 
-    Public ReadOnly Property AssessmentCode() As String
+    Public ReadOnly Property AssessmentCode() As String Implements ILKAssessmentViewModel.AssessmentCode
         Get
             ' Design mode shows sample text so the designer has something to render.
             If Bootstrapper.IsDesignMode OrElse LKAssessmentModel Is Nothing Then Return "(AssessmentCode Value)"
@@ -91,7 +91,7 @@ Public Class LKAssessmentViewModel
         End Get
     End Property
 
-    Public ReadOnly Property Position() As Integer
+    Public ReadOnly Property Position() As Integer Implements ILKAssessmentViewModel.Position
         Get
             If Bootstrapper.IsDesignMode OrElse LKAssessmentModel Is Nothing Then Return 1
             Return LKAssessmentModel.Position
@@ -122,7 +122,7 @@ Public Class LKAssessmentViewModel
     End Property
 
 
-    Public ReadOnly Property AssessmentValue() As Integer
+    Public ReadOnly Property AssessmentValue() As Integer Implements ILKAssessmentViewModel.AssessmentValue
         Get
             If Bootstrapper.IsDesignMode OrElse LKAssessmentModel Is Nothing Then Return 1
             Return LKAssessmentModel.AssessmentValue
@@ -150,7 +150,7 @@ Public Class LKAssessmentViewModel
             End Select
         End Get
     End Property
-    Public ReadOnly Property NQEQUIV() As Integer
+    Public ReadOnly Property NQEQUIV() As Integer Implements ILKAssessmentViewModel.NQEQUIV
         Get
             If Bootstrapper.IsDesignMode OrElse LKAssessmentModel Is Nothing Then Return 1
             Return LKAssessmentModel.NQEQUIV

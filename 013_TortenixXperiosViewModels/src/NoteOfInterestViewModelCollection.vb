@@ -242,7 +242,7 @@ Public Class NoteOfInterestViewModelCollection
 
 
     Private m_DataGridUID As String
-    Public Property DataGridUID As String
+    Public Property DataGridUID As String Implements IExcelViewModel.DataGridUID
         Get
             Return m_DataGridUID
         End Get
@@ -256,7 +256,7 @@ Public Class NoteOfInterestViewModelCollection
     End Property
 
     Private m_CurrentExportRecord As Integer
-    Public Property CurrentExportRecord As Integer
+    Public Property CurrentExportRecord As Integer Implements IExcelViewModel.CurrentExportRecord
         Get
             Return m_CurrentExportRecord
         End Get

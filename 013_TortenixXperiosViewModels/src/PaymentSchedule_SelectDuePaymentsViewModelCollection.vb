@@ -33,7 +33,7 @@ Public Class PaymentSchedule_SelectDuePaymentsViewModelCollection
 	''' <summary>
 	''' Set this to the id of the datagrid in the View to allow us to call the DataGrid Export Function
 	''' </summary>
-	Public Property DataGridUID() As String
+	Public Property DataGridUID() As String Implements IExcelViewModel.DataGridUID
 		Get
 			Return Me.m_DataGridUID
 		End Get
@@ -50,7 +50,7 @@ Public Class PaymentSchedule_SelectDuePaymentsViewModelCollection
 	''' <summary>
 	''' Used to track how many records have been exported by the grid to excel
 	''' </summary>
-	Public Property CurrentExportRecord() As Integer
+	Public Property CurrentExportRecord() As Integer Implements IExcelViewModel.CurrentExportRecord
 		Get
 			Return Me.m_CurrentExportRecord
 		End Get

@@ -149,7 +149,7 @@ Partial Public MustInherit Class PupilActivityViewModel
         End Get
     End Property
 
-    Public Overridable Property AcademicYear As System.Nullable(Of Guid)
+    Public Overridable Property AcademicYear As System.Nullable(Of Guid) Implements IPupilActivityViewModel.AcademicYear
     Public Overridable ReadOnly Property AcademicYear_Label As String
         Get
             Dim label As String = ""
@@ -170,7 +170,7 @@ Partial Public MustInherit Class PupilActivityViewModel
     Public Overridable ReadOnly Property AcademicYear_Visible As Boolean
     Public Overridable ReadOnly Property AcademicYear_ToolTip As String
 
-    Public Overridable Property ActivityPlanType As String
+    Public Overridable Property ActivityPlanType As String Implements IPupilActivityViewModel.ActivityPlanType
     Public Overridable ReadOnly Property ActivityPlanType_Label As String
     Public Overridable ReadOnly Property ActivityPlanType_Visible As Boolean
     Public Overridable ReadOnly Property ActivityPlanType_ToolTip As String
@@ -185,7 +185,7 @@ Partial Public MustInherit Class PupilActivityViewModel
         End Get
     End Property
 
-    Public Overridable Property ActivityRate As System.Nullable(Of Guid)
+    Public Overridable Property ActivityRate As System.Nullable(Of Guid) Implements IPupilActivityViewModel.ActivityRate
     Public Overridable ReadOnly Property ActivityRate_Label As String
     Public Overridable Property ActivityRate_IsChecked As Boolean
     Public Overridable ReadOnly Property ActivityRate_Visible As Boolean
@@ -206,7 +206,7 @@ Partial Public MustInherit Class PupilActivityViewModel
     ''' Unlike ChangeRequestDate this is not nullable, so an unset value reads as Date.MinValue
     ''' rather than Nothing.
     ''' </summary>
-    Public Overridable Property ApplicationDateTime As Date
+    Public Overridable Property ApplicationDateTime As Date Implements IPupilActivityViewModel.ApplicationDateTime
     Public Overridable ReadOnly Property ApplicationDateTime_Label As String
     Public Overridable ReadOnly Property ApplicationDateTime_Visible As Boolean
     Public Overridable ReadOnly Property ApplicationDateTime_ToolTip As String
@@ -216,24 +216,24 @@ Partial Public MustInherit Class PupilActivityViewModel
     Public Overridable ReadOnly Property ApplicationRef_Visible As Boolean
     Public Overridable ReadOnly Property ApplicationRef_ToolTip As String
 
-    Public Overridable Property Booker As System.Nullable(Of Guid)
+    Public Overridable Property Booker As System.Nullable(Of Guid) Implements IPupilActivityViewModel.Booker
     Public Overridable Property Booker_IsChecked As Boolean
     Public Overridable ReadOnly Property Booker_Label As String
     Public Overridable ReadOnly Property Booker_Visible As Boolean
     Public Overridable ReadOnly Property Booker_ToolTip As String
 
-    Public Overridable Property ChangeRequestDate As System.Nullable(Of Date)
+    Public Overridable Property ChangeRequestDate As System.Nullable(Of Date) Implements IPupilActivityViewModel.ChangeRequestDate
     Public Overridable Property ChangeRequestDate_IsChecked As Boolean
     Public Overridable ReadOnly Property ChangeRequestDate_Label As String
     Public Overridable ReadOnly Property ChangeRequestDate_Visible As Boolean
     Public Overridable ReadOnly Property ChangeRequestDate_ToolTip As String
 
-    Public Overridable Property ChangeRequestInfo As String
+    Public Overridable Property ChangeRequestInfo As String Implements IPupilActivityViewModel.ChangeRequestInfo
     Public Overridable ReadOnly Property ChangeRequestInfo_Label As String
     Public Overridable ReadOnly Property ChangeRequestInfo_Visible As Boolean
     Public Overridable ReadOnly Property ChangeRequestInfo_ToolTip As String
 
-    Public Overridable Property Debtor As System.Nullable(Of Guid)
+    Public Overridable Property Debtor As System.Nullable(Of Guid) Implements IPupilActivityViewModel.Debtor
     Public Overridable Property Debtor_IsChecked As Boolean
     Public Overridable ReadOnly Property Debtor_Label As String
     Public Overridable ReadOnly Property Debtor_Visible As Boolean
@@ -272,7 +272,7 @@ Partial Public MustInherit Class PupilActivityViewModel
     Public Overridable ReadOnly Property Quantity_Visible As Boolean
     Public Overridable ReadOnly Property Quantity_ToolTip As String
 
-    Public Overridable Property DepositInvoiceTransID As System.Nullable(Of Guid)
+    Public Overridable Property DepositInvoiceTransID As System.Nullable(Of Guid) Implements IPupilActivityViewModel.DepositInvoiceTransID
     Public Overridable Property DepositInvoiceTransID_IsChecked As Boolean
     Public Overridable ReadOnly Property DepositInvoiceTransID_Label As String
     Public Overridable ReadOnly Property DepositInvoiceTransID_Visible As Boolean
@@ -317,13 +317,13 @@ Partial Public MustInherit Class PupilActivityViewModel
     Public Overridable ReadOnly Property Bursary2Amt_Visible As Boolean
     Public Overridable ReadOnly Property Bursary2Amt_ToolTip As String
 
-    Public Overridable Property Remission As System.Nullable(Of Guid)
+    Public Overridable Property Remission As System.Nullable(Of Guid) Implements IPupilActivityViewModel.Remission
     Public Overridable Property Remission_IsChecked As Boolean
     Public Overridable ReadOnly Property Remission_Label As String
     Public Overridable ReadOnly Property Remission_Visible As Boolean
     Public Overridable ReadOnly Property Remission_ToolTip As String
 
-    Public Overridable Property Subsidy As System.Nullable(Of Guid)
+    Public Overridable Property Subsidy As System.Nullable(Of Guid) Implements IPupilActivityViewModel.Subsidy
     Public Overridable Property Subsidy_IsChecked As Boolean
     Public Overridable ReadOnly Property Subsidy_Label As String
     Public Overridable ReadOnly Property Subsidy_Visible As Boolean

@@ -8,7 +8,7 @@ Partial Public MustInherit Class PupilActivityViewModel
 
 #Region " Term Invoice Line IDs "
 
-    Public Overridable Property [Term1InvoiceLineID]() As System.Nullable(Of System.Guid)
+    Public Overridable Property [Term1InvoiceLineID]() As System.Nullable(Of System.Guid) Implements IPupilActivityViewModel.Term1InvoiceLineID
 
     Public Overridable Property [Term1InvoiceLineID_IsChecked]() As Boolean
 
@@ -20,7 +20,7 @@ Partial Public MustInherit Class PupilActivityViewModel
     Public Overridable ReadOnly Property Term1InvoiceLineID_ToolTip() As String
 
 
-    Public Overridable Property [Term2InvoiceLineID]() As System.Nullable(Of System.Guid)
+    Public Overridable Property [Term2InvoiceLineID]() As System.Nullable(Of System.Guid) Implements IPupilActivityViewModel.Term2InvoiceLineID
 
     Public Overridable Property [Term2InvoiceLineID_IsChecked]() As Boolean
 
@@ -32,7 +32,7 @@ Partial Public MustInherit Class PupilActivityViewModel
     Public Overridable ReadOnly Property Term2InvoiceLineID_ToolTip() As String
 
 
-    Public Overridable Property [Term3InvoiceLineID]() As System.Nullable(Of System.Guid)
+    Public Overridable Property [Term3InvoiceLineID]() As System.Nullable(Of System.Guid) Implements IPupilActivityViewModel.Term3InvoiceLineID
 
     Public Overridable Property [Term3InvoiceLineID_IsChecked]() As Boolean
 
@@ -44,7 +44,7 @@ Partial Public MustInherit Class PupilActivityViewModel
     Public Overridable ReadOnly Property Term3InvoiceLineID_ToolTip() As String
 
 
-    Public Overridable Property [Term4InvoiceLineID]() As System.Nullable(Of System.Guid)
+    Public Overridable Property [Term4InvoiceLineID]() As System.Nullable(Of System.Guid) Implements IPupilActivityViewModel.Term4InvoiceLineID
 
     Public Overridable Property [Term4InvoiceLineID_IsChecked]() As Boolean
 
@@ -56,7 +56,7 @@ Partial Public MustInherit Class PupilActivityViewModel
     Public Overridable ReadOnly Property Term4InvoiceLineID_ToolTip() As String
 
 
-    Public Overridable Property [Term5InvoiceLineID]() As System.Nullable(Of System.Guid)
+    Public Overridable Property [Term5InvoiceLineID]() As System.Nullable(Of System.Guid) Implements IPupilActivityViewModel.Term5InvoiceLineID
 
     Public Overridable Property [Term5InvoiceLineID_IsChecked]() As Boolean
 
@@ -68,7 +68,7 @@ Partial Public MustInherit Class PupilActivityViewModel
     Public Overridable ReadOnly Property Term5InvoiceLineID_ToolTip() As String
 
 
-    Public Overridable Property [Term6InvoiceLineID]() As System.Nullable(Of System.Guid)
+    Public Overridable Property [Term6InvoiceLineID]() As System.Nullable(Of System.Guid) Implements IPupilActivityViewModel.Term6InvoiceLineID
 
     Public Overridable Property [Term6InvoiceLineID_IsChecked]() As Boolean
 
@@ -97,7 +97,7 @@ Partial Public MustInherit Class PupilActivityViewModel
     Public Overridable ReadOnly Property LedgerCode_ToolTip() As String
 
 
-    Public Overridable Property [ServiceType]() As System.Guid
+    Public Overridable Property [ServiceType]() As System.Guid Implements IPupilActivityViewModel.ServiceType
 
     Public Overridable ReadOnly Property ServiceType_Label() As String
 

@@ -106,7 +106,7 @@ Partial Public MustInherit Class PupilActivityViewModel
         MyBase.PropertyModified(PropertyName, OldValue, SetModified)
     End Sub
 
-    Protected Friend Sub RefreshFinancialDisplay()
+    Protected Friend Sub RefreshFinancialDisplay() Implements IPupilActivityViewModel.RefreshFinancialDisplay
         ' Raises change notifications for the financial visibility flags and installment texts so
         ' that bound views re-read them.
         RaisePropertyChanged("VATCode_Visible")

@@ -101,7 +101,7 @@ Partial Public MustInherit Class PupilActivityViewModel
 
 #Region "Properties for InvoiceTransID"
 
-    Public Overridable Property InvoiceTransID As System.Nullable(Of System.Guid)
+    Public Overridable Property InvoiceTransID As System.Nullable(Of System.Guid) Implements IPupilActivityViewModel.InvoiceTransID
 
     Private _InvoiceTransID_IsChecked As Boolean
     Public Overridable Property InvoiceTransID_IsChecked As Boolean
@@ -165,7 +165,7 @@ Partial Public MustInherit Class PupilActivityViewModel
 
 #Region "Properties for FinishDate"
 
-    Public Overridable Property FinishDate As System.Nullable(Of Date)
+    Public Overridable Property FinishDate As System.Nullable(Of Date) Implements IPupilActivityViewModel.FinishDate
 
     Private _FinishDate_IsChecked As Boolean
     Public Overridable Property FinishDate_IsChecked As Boolean
@@ -313,7 +313,7 @@ Partial Public MustInherit Class PupilActivityViewModel
 
 #Region "Properties for LeaveRequestDate"
 
-    Public Overridable Property LeaveRequestDate As System.Nullable(Of Date)
+    Public Overridable Property LeaveRequestDate As System.Nullable(Of Date) Implements IPupilActivityViewModel.LeaveRequestDate
 
     Private _LeaveRequestDate_IsChecked As Boolean
     Public Overridable Property LeaveRequestDate_IsChecked As Boolean
@@ -377,7 +377,7 @@ Partial Public MustInherit Class PupilActivityViewModel
 
 #Region "Properties for LeaveReasonInfo"
 
-    Public Overridable Property LeaveReasonInfo As String
+    Public Overridable Property LeaveReasonInfo As String Implements IPupilActivityViewModel.LeaveReasonInfo
 
     Private _LeaveReasonInfo_Label As String
     Public Overridable ReadOnly Property LeaveReasonInfo_Label As String
@@ -643,7 +643,7 @@ Partial Public MustInherit Class PupilActivityViewModel
 
 #Region "Properties for PupilID"
 
-    Public Overridable Property PupilID As System.Nullable(Of System.Guid)
+    Public Overridable Property PupilID As System.Nullable(Of System.Guid) Implements IPupilActivityViewModel.PupilID
 
     Private _PupilID_IsChecked As Boolean
     Public Overridable Property PupilID_IsChecked As Boolean
@@ -834,7 +834,7 @@ Partial Public MustInherit Class PupilActivityViewModel
 
 #Region "Properties for Status"
 
-    Public Overridable Property Status As String
+    Public Overridable Property Status As String Implements IPupilActivityViewModel.Status
 
     Private _Status_Label As String
     Public Overridable ReadOnly Property Status_Label As String
@@ -923,7 +923,7 @@ Partial Public MustInherit Class PupilActivityViewModel
 
 #Region "Properties for Narrative"
 
-    Public Overridable Property Narrative As String
+    Public Overridable Property Narrative As String Implements IPupilActivityViewModel.Narrative
 
     Private _Narrative_Label As String
     Public Overridable ReadOnly Property Narrative_Label As String

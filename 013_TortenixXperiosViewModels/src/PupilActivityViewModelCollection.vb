@@ -1053,11 +1053,10 @@ Partial Public Class PupilActivityViewModelCollection : Inherits ListBaseViewMod
 	''' <value></value>
 	''' <returns></returns>
 	''' <remarks></remarks>
-	ReadOnly Property IsParentOnScheduleView As Boolean Implements IActivityClientViewModel.IsChildOnScheduleView, IActivityClientViewModel.IsParentOnScheduleView
+	ReadOnly Property IsParentOnScheduleView As Boolean Implements IActivityClientViewModel.IsParentOnScheduleView
 		Get
-			' The interface member is IsChildOnScheduleView, which this class exposes as
-			' IsParentOnScheduleView. It reads the root's value and falls back to False, after the
-			' error message, when the root does not implement IActivityServiceViewModel.
+			' Reads the root's IsChildOnScheduleView and falls back to False, after the error
+			' message, when the root does not implement IActivityServiceViewModel.
 			If GetType(IActivityServiceViewModel).IsAssignableFrom(Me.RootViewModel?.GetType) Then
 				Return DirectCast(Me.RootViewModel, IActivityServiceViewModel).IsChildOnScheduleView
 			Else
@@ -1077,7 +1076,7 @@ Partial Public Class PupilActivityViewModelCollection : Inherits ListBaseViewMod
 	''' We do not use IsChildOnScheduleView for this call,as that is only not false when the parent is actually in the Planner. Planner mode hmainly deals with
 	''' lesson scheduling (main or related child lessons).
 	''' </remarks>
-	ReadOnly Property IsParentOnDiaryView As Boolean Implements IActivityClientViewModel.IsChildOnDiaryView, IActivityClientViewModel.IsParentOnDiaryView
+	ReadOnly Property IsParentOnDiaryView As Boolean Implements IActivityClientViewModel.IsParentOnDiaryView
 		Get
 			' This reads the root's IsChildOnDiaryView, with the same False fallback on a missing
 			' or mismatched root. It is a separate member from IsParentOnScheduleView.

@@ -16,7 +16,7 @@ Public Class RefundApprovalTaskViewModelCollection
     ''' <summary>
     ''' The contact ledger collection avliable on the parent
     ''' </summary>
-    Public Property ContactLedgerViewModelCollection As ContactLedgerViewModelCollection
+    Public Property ContactLedgerViewModelCollection As ContactLedgerViewModelCollection Implements IActivityServiceViewModel.ContactLedgerViewModelCollection
         Get
             Return m_ContactLedgerViewModelCollection
         End Get
@@ -32,7 +32,7 @@ Public Class RefundApprovalTaskViewModelCollection
     ''' <summary>
     ''' The diary collection avalible on the parent
     ''' </summary>
-    Public Property DiaryViewModelCollection As DiaryViewModelCollection
+    Public Property DiaryViewModelCollection As DiaryViewModelCollection Implements IActivityServiceViewModel.DiaryViewModelCollection
         Get
             Return m_DiaryViewModelCollection
         End Get
@@ -46,7 +46,7 @@ Public Class RefundApprovalTaskViewModelCollection
     ''' <summary>
     ''' The Activiites for the parent
     ''' </summary>
-    Public Property ContactActivityViewModelCollection As ContactActivityViewModelCollection
+    Public Property ContactActivityViewModelCollection As ContactActivityViewModelCollection Implements IActivityServiceViewModel.ContactActivityViewModelCollection
         Get
             Return m_ContactActivityViewModelCollection
         End Get
@@ -60,7 +60,7 @@ Public Class RefundApprovalTaskViewModelCollection
     ''' <summary>
     ''' Activity Plans
     ''' </summary>
-    Public Property ActivityPlanViewModelCollection As ActivityPlanViewModelCollection
+    Public Property ActivityPlanViewModelCollection As ActivityPlanViewModelCollection Implements IActivityServiceViewModel.ActivityPlanViewModelCollection
         Get
             Return m_ActivityPlanViewModelCollection
         End Get
@@ -74,7 +74,7 @@ Public Class RefundApprovalTaskViewModelCollection
     ''' <summary>
     ''' Resource Assignments for the parent
     ''' </summary>
-    Public Property ResourceAssignmentViewModelCollection As ResourceAssignmentViewModelCollection
+    Public Property ResourceAssignmentViewModelCollection As ResourceAssignmentViewModelCollection Implements IActivityServiceViewModel.ResourceAssignmentViewModelCollection
         Get
             Return m_ResourceAssignmentViewModelCollection
         End Get
@@ -88,7 +88,7 @@ Public Class RefundApprovalTaskViewModelCollection
     ''' <summary>
     ''' The pupil activties on the parent
     ''' </summary>
-    Public Property PupilActivityViewModelCollection As PupilActivityViewModelCollection
+    Public Property PupilActivityViewModelCollection As PupilActivityViewModelCollection Implements IActivityServiceViewModel.PupilActivityViewModelCollection
         Get
             Return m_PupilActivityViewModelCollection
         End Get

@@ -83,7 +83,7 @@ Public Class TeacherPayClaim_SelectPayClaimApprovalsViewModelCollection
 #Region " DataGrid "
 
     Private m_CurrentExportRecord As Integer
-    Public Property CurrentExportRecord As Integer
+    Public Property CurrentExportRecord As Integer Implements IExcelViewModel.CurrentExportRecord
         Get
             Return m_CurrentExportRecord
         End Get
@@ -97,7 +97,7 @@ Public Class TeacherPayClaim_SelectPayClaimApprovalsViewModelCollection
     End Property
 
     Private m_DataGridUID As String
-    Public Property DataGridUID As String
+    Public Property DataGridUID As String Implements IExcelViewModel.DataGridUID
         Get
             Return m_DataGridUID
         End Get

@@ -103,7 +103,7 @@ Public Class TeacherPayClaim_SelectProcessedClaimsViewModelCollection
   ''' <summary>
   ''' Change notification is raised only when the value actually changes.
   ''' </summary>
-  Public Property CurrentExportRecord As Int32
+  Public Property CurrentExportRecord As Int32 Implements IExcelViewModel.CurrentExportRecord
     Get
       Return m_CurrentExportRecord
     End Get
@@ -118,7 +118,7 @@ Public Class TeacherPayClaim_SelectProcessedClaimsViewModelCollection
   End Property
 
   Private m_DataGridUID As String
-  Public Property DataGridUID As String
+  Public Property DataGridUID As String Implements IExcelViewModel.DataGridUID
     Get
       Return m_DataGridUID
     End Get

@@ -193,7 +193,7 @@ Public Class Teacher_SelectTeacherDBSInfoViewModelCollection
      Return ServerReply
 
    End Function
-   Public Property CurrentExportRecord As Integer
+   Public Property CurrentExportRecord As Integer Implements IExcelViewModel.CurrentExportRecord
        Get
            Return Me.m_CurrentExportRecord
        End Get
@@ -205,7 +205,7 @@ Public Class Teacher_SelectTeacherDBSInfoViewModelCollection
 
        End Set
    End Property
-   Public Property DataGridUID As String
+   Public Property DataGridUID As String Implements IExcelViewModel.DataGridUID
        Get
            Return Me.m_DataGridUID
        End Get

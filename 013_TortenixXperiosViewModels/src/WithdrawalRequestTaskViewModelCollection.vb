@@ -20,7 +20,7 @@ Public Class WithdrawalRequestTaskViewModelCollection
   Private m_PupilActivityViewModelCollection As PupilActivityViewModelCollection
   Private m_ResourceAssignmentViewModelCollection As ResourceAssignmentViewModelCollection
 
-  Public Property ContactLedgerViewModelCollection As ContactLedgerViewModelCollection
+  Public Property ContactLedgerViewModelCollection As ContactLedgerViewModelCollection Implements IActivityServiceViewModel.ContactLedgerViewModelCollection
     Get
       Return m_ContactLedgerViewModelCollection
     End Get
@@ -30,7 +30,7 @@ Public Class WithdrawalRequestTaskViewModelCollection
     End Set
   End Property
 
-  Public Property DiaryViewModelCollection As DiaryViewModelCollection
+  Public Property DiaryViewModelCollection As DiaryViewModelCollection Implements IActivityServiceViewModel.DiaryViewModelCollection
     Get
       Return m_DiaryViewModelCollection
     End Get
@@ -39,7 +39,7 @@ Public Class WithdrawalRequestTaskViewModelCollection
     End Set
   End Property
 
-  Public Property ContactActivityViewModelCollection As ContactActivityViewModelCollection
+  Public Property ContactActivityViewModelCollection As ContactActivityViewModelCollection Implements IActivityServiceViewModel.ContactActivityViewModelCollection
     Get
       Return m_ContactActivityViewModelCollection
     End Get
@@ -48,7 +48,7 @@ Public Class WithdrawalRequestTaskViewModelCollection
     End Set
   End Property
 
-  Public Property ActivityPlanViewModelCollection As ActivityPlanViewModelCollection
+  Public Property ActivityPlanViewModelCollection As ActivityPlanViewModelCollection Implements IActivityServiceViewModel.ActivityPlanViewModelCollection
     Get
       Return m_ActivityPlanViewModelCollection
     End Get
@@ -57,7 +57,7 @@ Public Class WithdrawalRequestTaskViewModelCollection
     End Set
   End Property
 
-  Public Property PupilActivityViewModelCollection As PupilActivityViewModelCollection
+  Public Property PupilActivityViewModelCollection As PupilActivityViewModelCollection Implements IActivityServiceViewModel.PupilActivityViewModelCollection
     Get
       Return m_PupilActivityViewModelCollection
     End Get
@@ -66,7 +66,7 @@ Public Class WithdrawalRequestTaskViewModelCollection
     End Set
   End Property
 
-  Public Property ResourceAssignmentViewModelCollection As ResourceAssignmentViewModelCollection
+  Public Property ResourceAssignmentViewModelCollection As ResourceAssignmentViewModelCollection Implements IActivityServiceViewModel.ResourceAssignmentViewModelCollection
     Get
       Return m_ResourceAssignmentViewModelCollection
     End Get

@@ -10,7 +10,7 @@ Public Class ZendevioContactViewModel
     Inherits ListItemBaseViewModel
     Implements IZendevioContactViewModel
 
-    Public Property ZendevioContactModel As ZendevioContactModel
+    Public Property ZendevioContactModel As ZendevioContactModel Implements IZendevioContactViewModel.ZendevioContactModel
         Get
             ' Returns the base item model as a ZendevioContactModel, so ItemModelBase must hold a
             ' ZendevioContactModel or Nothing.
@@ -176,7 +176,7 @@ Public Class ZendevioContactViewModel
         End Get
     End Property
 
-    Public Property Surname As String
+    Public Property Surname As String Implements IZendevioContactViewModel.Surname
         Get
             If IsDesignMode Then Return "(Surname Value)"
             If ZendevioContactModel Is Nothing Then Return Nothing
@@ -837,7 +837,7 @@ Public Class ZendevioContactViewModel
     End Property
 
 
-    Public Property UserPrincipalName As String
+    Public Property UserPrincipalName As String Implements IZendevioContactViewModel.UserPrincipalName
         Get
             If IsDesignMode Then Return "(UserPrincipalName Value)"
             If ZendevioContactModel Is Nothing Then Return Nothing
@@ -895,7 +895,7 @@ Public Class ZendevioContactViewModel
     End Property
 
 
-    Public Property CreationType As String
+    Public Property CreationType As String Implements IZendevioContactViewModel.CreationType
         Get
             If IsDesignMode Then Return "(CreationType Value)"
             If ZendevioContactModel Is Nothing Then Return Nothing
@@ -954,7 +954,7 @@ Public Class ZendevioContactViewModel
     End Property
 
 
-    Public Property Password As String
+    Public Property Password As String Implements IZendevioContactViewModel.Password
         Get
             If IsDesignMode Then Return "(Password Value)"
             If ZendevioContactModel Is Nothing Then Return Nothing
@@ -1368,7 +1368,7 @@ Public Class ZendevioContactViewModel
     End Property
 
 
-    Public Property ForcePasswordReset As Boolean
+    Public Property ForcePasswordReset As Boolean Implements IZendevioContactViewModel.ForcePasswordReset
         Get
             If IsDesignMode Then Return "(ForcePasswordReset Value)"
             If ZendevioContactModel Is Nothing Then Return Nothing
@@ -1517,7 +1517,7 @@ Public Class ZendevioContactViewModel
         End Get
     End Property
 
-    Public Property EmailSignIn As String
+    Public Property EmailSignIn As String Implements IZendevioContactViewModel.EmailSignIn
         Get
             If ZendevioContactModel Is Nothing Then Return ""
 
@@ -1699,7 +1699,7 @@ Public Class ZendevioContactViewModel
     ''' The image is held only in this view model's field, not on ZendevioContactModel, and the
     ''' model is not marked as modified by it.
     ''' </summary>
-    Public Property Thumbnail() As Byte()
+    Public Property Thumbnail() As Byte() Implements IZendevioContactViewModel.Thumbnail
         Get
             Return m_Thumbnail
         End Get
@@ -1719,7 +1719,7 @@ Public Class ZendevioContactViewModel
     End Property
 
     Private _NewThumbnail As Boolean = False
-    Public Property NewThumbnail As Boolean
+    Public Property NewThumbnail As Boolean Implements IZendevioContactViewModel.NewThumbnail
         Get
             Return _NewThumbnail
         End Get
@@ -1734,7 +1734,7 @@ Public Class ZendevioContactViewModel
     ''' The pending sign-in email is held only here. Setting it touches neither the model's Email
     ''' nor its Identities.
     ''' </summary>
-    Public Property NewSignInEmail() As String
+    Public Property NewSignInEmail() As String Implements IZendevioContactViewModel.NewSignInEmail
         Get
             Return m_NewSignInEmail
         End Get
@@ -1874,7 +1874,7 @@ Public Class ZendevioContactViewModel
 
 
     <VSEditor("tblZendevioContact", "ZendevioID")>
-    Public Property ZendevioID() As Guid
+    Public Property ZendevioID() As Guid Implements IZendevioContactViewModel.ZendevioID
         Get
             If IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             If ZendevioContactModel Is Nothing Then Return Nothing
