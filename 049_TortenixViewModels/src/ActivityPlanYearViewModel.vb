@@ -2334,7 +2334,7 @@ Partial Public Class ActivityPlanYearViewModel
     Public Overrides Async Function GetItem(ID As Guid, Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
         ' Sets the ID first, because the parameterless overload reads Me.ID.
         Me.ID = ID
-        GetItem = Await GetItem(IncludeDependantsMask)
+        Return Await GetItem(IncludeDependantsMask)
     End Function
 
 

@@ -289,7 +289,7 @@ Public Class ApplicationContactConsentViewModelCollection
         End If
 
         ' Always True, even when the lookup request failed.
-        LoadLookups = True
+        Return True
 
     End Function
 

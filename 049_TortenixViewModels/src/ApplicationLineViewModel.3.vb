@@ -24,7 +24,7 @@ Partial Public Class ApplicationLineViewModel
     '''<summary>
     ''' VegaSchemDbObject:LedgerCode
     '''</summary>
-    <VSEditor("tblApplicationLine", "LedgerCode", "")> Public Property LedgerCode As Nullable(Of Guid)
+    <VSEditor("tblApplicationLine", "LedgerCode")> Public Property LedgerCode As Nullable(Of Guid)
         Get
             ' In design mode there is no model, so a fixed placeholder is returned. It is not
             ' Nothing, so LedgerCode_IsChecked reads True in the designer.
@@ -156,7 +156,7 @@ Partial Public Class ApplicationLineViewModel
     '''<summary>
     ''' VegaSchemDbObject:LedgerCodeRef
     '''</summary>
-    <VSEditor("tblApplicationLine", "LedgerCodeRef", "", MaxLength:=50)> Public Property LedgerCodeRef As String
+    <VSEditor("tblApplicationLine", "LedgerCodeRef", MaxLength:=50)> Public Property LedgerCodeRef As String
         Get
             If Bootstrapper.IsDesignMode Then
                 ' Design-mode placeholder text, so the designer shows a non-empty field.
@@ -243,7 +243,7 @@ Partial Public Class ApplicationLineViewModel
     '''<summary>
     ''' VegaSchemDbObject:PupilID
     '''</summary>
-    <VSEditor("tblApplicationLine", "PupilID", "")> Public Property PupilID As Nullable(Of Guid)
+    <VSEditor("tblApplicationLine", "PupilID")> Public Property PupilID As Nullable(Of Guid)
         Get
             If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
@@ -351,7 +351,7 @@ Partial Public Class ApplicationLineViewModel
     '''<summary>
     ''' VegaSchemDbObject:AdditionalInformationForm
     '''</summary>
-    <VSEditor("tblApplicationLine", "AdditionalInformationForm", "")> Public Property AdditionalInformationForm As Nullable(Of Guid)
+    <VSEditor("tblApplicationLine", "AdditionalInformationForm")> Public Property AdditionalInformationForm As Nullable(Of Guid)
         Get
             If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
@@ -478,7 +478,7 @@ Partial Public Class ApplicationLineViewModel
     '''<summary>
     ''' VegaSchemDbObject:AdditionalInformationXML
     '''</summary>
-    <VSEditor("tblApplicationLine", "AdditionalInformationXML", "", MaxLength:=10000)> Public Property AdditionalInformationXML As String
+    <VSEditor("tblApplicationLine", "AdditionalInformationXML", MaxLength:=10000)> Public Property AdditionalInformationXML As String
         Get
             If Bootstrapper.IsDesignMode Then
                 Return "(AdditionalInformationXML Value)"
@@ -579,7 +579,7 @@ Partial Public Class ApplicationLineViewModel
     '''<summary>
     ''' VegaSchemDbObject:HireInformationForm
     '''</summary>
-    <VSEditor("tblApplicationLine", "HireInformationForm", "")> Public Property HireInformationForm As Nullable(Of Guid)
+    <VSEditor("tblApplicationLine", "HireInformationForm")> Public Property HireInformationForm As Nullable(Of Guid)
         Get
             If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
@@ -705,7 +705,7 @@ Partial Public Class ApplicationLineViewModel
     '''<summary>
     ''' VegaSchemDbObject:HireInformationXML
     '''</summary>
-    <VSEditor("tblApplicationLine", "HireInformationXML", "", MaxLength:=10000)> Public Property HireInformationXML As String
+    <VSEditor("tblApplicationLine", "HireInformationXML", MaxLength:=10000)> Public Property HireInformationXML As String
         Get
             If Bootstrapper.IsDesignMode Then
                 Return "(HireInformationXML Value)"
@@ -804,7 +804,7 @@ Partial Public Class ApplicationLineViewModel
     '''<summary>
     ''' VegaSchemDbObject:EnroleeType
     '''</summary>
-    <VSEditor("tblApplicationLine", "EnroleeType", "")> Public Property EnroleeType As Integer
+    <VSEditor("tblApplicationLine", "EnroleeType")> Public Property EnroleeType As Integer
         Get
             If Bootstrapper.IsDesignMode Then
                 ' Design mode returns 1 rather than 0, so the View-mode rule that hides 0 does not
@@ -890,7 +890,7 @@ Partial Public Class ApplicationLineViewModel
     '''<summary>
     ''' VegaSchemDbObject:ApplicationLineNo
     '''</summary>
-    <VSEditor("tblApplicationLine", "ApplicationLineNo", "")> Public Property ApplicationLineNo As Integer
+    <VSEditor("tblApplicationLine", "ApplicationLineNo")> Public Property ApplicationLineNo As Integer
         Get
             If Bootstrapper.IsDesignMode Then
                 ' Returns 1 in design mode, so the zero-hiding rule does not apply there.
@@ -974,7 +974,7 @@ Partial Public Class ApplicationLineViewModel
     '''<summary>
     ''' VegaSchemDbObject:ServiceType
     '''</summary>
-    <VSEditor("tblApplicationLine", "ServiceType", "")> Public Property ServiceType As Guid
+    <VSEditor("tblApplicationLine", "ServiceType")> Public Property ServiceType As Guid
         Get
             ' ServiceType has no label, visibility or tooltip members. Being non-nullable, it has
             ' no IsChecked switch either.

@@ -72,7 +72,7 @@ Partial Public Class ApplicationLineViewModel
 #Region "Properties"
 
 #Region "ApplicationLine"
-  <VSEditor(TableName:="tblApplicationLine", ColumnName:="ApplicationLine")>
+  <VSEditor("tblApplicationLine", "ApplicationLine")>
   Public Property ApplicationLine As System.Guid
     Get
       ' In the designer a fixed placeholder is returned so no model is needed. With no model,
@@ -140,7 +140,7 @@ Partial Public Class ApplicationLineViewModel
 
 #End Region
 #Region "ApplicationID"
-  <VSEditor(TableName:="tblApplicationLine", ColumnName:="ApplicationID")>
+  <VSEditor("tblApplicationLine", "ApplicationID")>
   Public Property ApplicationID As System.Guid
     Get
       If Bootstrapper.isDesignMode Then
@@ -195,7 +195,7 @@ Partial Public Class ApplicationLineViewModel
   ''' <summary>
   ''' The column holds a single character, so editors limit input to one character.
   ''' </summary>
-  <VSEditor(TableName:="tblApplicationLine", ColumnName:="ApplicationLineType", MaxLength:=1)>
+  <VSEditor("tblApplicationLine", "ApplicationLineType", MaxLength:=1)>
   Public Property ApplicationLineType As String
     Get
       If Bootstrapper.isDesignMode Then
@@ -253,7 +253,7 @@ Partial Public Class ApplicationLineViewModel
 
 #End Region
 #Region "VenueContactID"
-  <VSEditor(TableName:="tblApplicationLine", ColumnName:="VenueContactID")>
+  <VSEditor("tblApplicationLine", "VenueContactID")>
   Public Property VenueContactID As System.Guid?
     Get
       If Bootstrapper.isDesignMode Then
@@ -332,7 +332,7 @@ Partial Public Class ApplicationLineViewModel
 
 #End Region
 #Region "VenueName"
-  <VSEditor(TableName:="tblApplicationLine", ColumnName:="VenueName", MaxLength:=100)>
+  <VSEditor("tblApplicationLine", "VenueName", MaxLength:=100)>
   Public Property VenueName As String
     Get
       If Bootstrapper.isDesignMode Then
@@ -388,7 +388,7 @@ Partial Public Class ApplicationLineViewModel
 
 #End Region
 #Region "ActivityID"
-  <VSEditor(TableName:="tblApplicationLine", ColumnName:="ActivityID")>
+  <VSEditor("tblApplicationLine", "ActivityID")>
   Public Property ActivityID As System.Guid?
     Get
       If Bootstrapper.isDesignMode Then
@@ -460,7 +460,7 @@ Partial Public Class ApplicationLineViewModel
 
 #End Region
 #Region "ActivityDsc"
-  <VSEditor(TableName:="tblApplicationLine", ColumnName:="ActivityDsc", MaxLength:=100)>
+  <VSEditor("tblApplicationLine", "ActivityDsc", MaxLength:=100)>
   Public Property ActivityDsc As String
     Get
       If Bootstrapper.isDesignMode Then
@@ -514,7 +514,7 @@ Partial Public Class ApplicationLineViewModel
 
 #End Region
 #Region "ActivityCode"
-  <VSEditor(TableName:="tblApplicationLine", ColumnName:="ActivityCode", MaxLength:=30)>
+  <VSEditor("tblApplicationLine", "ActivityCode", MaxLength:=30)>
   Public Property ActivityCode As String
     Get
       If Bootstrapper.isDesignMode Then
@@ -583,7 +583,7 @@ Partial Public Class ApplicationLineViewModel
             Return result
         End Get
     End Property
-    <VSEditor(TableName:="tblApplicationLine", ColumnName:="StartDate")>
+    <VSEditor("tblApplicationLine", "StartDate")>
   Public Property StartDate() As Date?
     Get
       If Bootstrapper.isDesignMode Then
@@ -679,7 +679,7 @@ Partial Public Class ApplicationLineViewModel
             Return result
         End Get
     End Property
-    <VSEditor(TableName:="tblApplicationLine", ColumnName:="Cost")>
+    <VSEditor("tblApplicationLine", "Cost")>
   Public Property Cost() As System.Decimal
     Get
       If Bootstrapper.isDesignMode Then

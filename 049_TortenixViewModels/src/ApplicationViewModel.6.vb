@@ -489,7 +489,6 @@ Partial Public Class ApplicationViewModel
 
     End Sub
 
-    Public Property ApplicationLineViewModelCollection As ApplicationLineViewModelCollection
 
     Public Property CurrentApplicationLineViewModel() As ApplicationLineViewModel
         Get

@@ -351,7 +351,7 @@ Public Class ApplicationViewModelCollection
     End If
 
     'Return the reply
-    GetItem = Reply
+    Return Reply
   End Function
 
   ''' <summary>
@@ -450,7 +450,7 @@ Public Class ApplicationViewModelCollection
     End If
 
     ' The reply is the server's answer when items were sent, or a new default reply otherwise.
-    UpdateListAsync = ServerReply
+    Return ServerReply
   End Function
 
   Public Overrides Async Function LoadLookups() As Task(Of Boolean)
@@ -603,7 +603,7 @@ Public Class ApplicationViewModelCollection
 
     End If
 
-    LoadLookups = True
+    Return True
   End Function
 
 End Class

@@ -352,7 +352,7 @@ End Property
     
 #End Region
 #Region " ToolBar and Menu "
-    Public Overrides Function DefineMenuToolBar() As System.Collections.ObjectModel.ObservableCollection(Of ToolBarItem)
+    Public Overrides Function DefineMenuToolBar() As List(Of ToolBarItem)
         Return ToolBarItems
     End Function
 

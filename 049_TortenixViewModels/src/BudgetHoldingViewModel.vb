@@ -1125,7 +1125,7 @@ Partial Public Class BudgetHoldingViewModel
 				Reply.ResultInformation = ""
 				Reply.Success = False
 				Reply.ErrorContext = New ErrorContext(String.Format("BudgetHolding with ID {0} not found", Me.ID), "", "")
-				GetItem = Reply.ToServerReplyContext
+				Return Reply.ToServerReplyContext
 				Exit Function
 			End If
 			Me.ItemModel = Reply.Model
@@ -1134,7 +1134,7 @@ Partial Public Class BudgetHoldingViewModel
 			Me.RaisePropertyChanged("")
 			Me.Modified = False
 		End If
-		GetItem = Reply.ToServerReplyContext
+		Return Reply.ToServerReplyContext
 	End Function
 #End Region
 #Region " Save "
@@ -1161,7 +1161,7 @@ Partial Public Class BudgetHoldingViewModel
 			' This Save has no UpdateLKData step, unlike the EventDelegateExtra one.
 			Me.Modified = False
 		End If
-		Save = Reply
+		Return Reply
 	End Function
 #End Region
 	Public Function EnsureActivityLKLoaded() As Task

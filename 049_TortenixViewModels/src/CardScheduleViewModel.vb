@@ -359,7 +359,7 @@ Public Property DueBy As Date
     End Property
 
 
-    <VSEditor("tblCardSchedule", "Notes", 255)> _
+    <VSEditor("tblCardSchedule", "Notes", MaxLength:=255)> _
 Public Property Notes As String
         Get
             If Bootstrapper.isDesignMode Then Return "(Notes Value)"
@@ -520,7 +520,7 @@ Public Property Debtor As Guid
     ''' <summary>
     ''' The editor attribute gives a length of 1, so Status holds a single-letter code.
     ''' </summary>
-    <VSEditor("tblCardSchedule", "Status", 1)> _
+    <VSEditor("tblCardSchedule", "Status", MaxLength:=1)> _
 Public Property Status As String
         Get
             ' The design placeholder A displays as Active.
@@ -590,7 +590,7 @@ Public Property Status As String
     End Property
 
 
-    <VSEditor("tblCardSchedule", "CustomerRef", 50)> _
+    <VSEditor("tblCardSchedule", "CustomerRef", MaxLength:=50)> _
 Public Property CustomerRef As String
         Get
             If Bootstrapper.isDesignMode Then Return "(CustomerRef Value)"
@@ -656,7 +656,7 @@ Public Property CustomerRef As String
     End Property
 
 
-    <VSEditor("tblCardSchedule", "CardTransRef", 100)> _
+    <VSEditor("tblCardSchedule", "CardTransRef", MaxLength:=100)> _
 Public Property CardTransRef As String
         Get
             If Bootstrapper.isDesignMode Then Return "(CardTransRef Value)"
@@ -725,7 +725,7 @@ Public Property CardTransRef As String
     ''' <summary>
     ''' The editor length is 4, so the field holds at most four characters.
     ''' </summary>
-    <VSEditor("tblCardSchedule", "Last4Digits", 4)> _
+    <VSEditor("tblCardSchedule", "Last4Digits", MaxLength:=4)> _
 Public Property Last4Digits As String
         Get
             If Bootstrapper.isDesignMode Then Return "(Last4Digits Value)"
@@ -791,7 +791,7 @@ Public Property Last4Digits As String
     End Property
 
 
-    <VSEditor("tblCardSchedule", "CardType", 50)> _
+    <VSEditor("tblCardSchedule", "CardType", MaxLength:=50)> _
 Public Property CardType As String
         Get
             If Bootstrapper.isDesignMode Then Return "(CardType Value)"
@@ -860,7 +860,7 @@ Public Property CardType As String
     ''' <summary>
     ''' The editor length is 5 characters.
     ''' </summary>
-    <VSEditor("tblCardSchedule", "Expires", 5)> _
+    <VSEditor("tblCardSchedule", "Expires", MaxLength:=5)> _
 Public Property Expires As String
         Get
             If Bootstrapper.isDesignMode Then Return "(Expires Value)"
@@ -1269,7 +1269,7 @@ Public ReadOnly Property InvoiceTransID_PaidValue As Decimal
             Return False
         End Get
     End Property
-    <VSEditor("tblDLInvoice", "Status", 1)> _
+    <VSEditor("tblDLInvoice", "Status", MaxLength:=1)> _
 Public ReadOnly Property InvoiceTransID_Status As String
         Get
             If isDesignMode Then Return "D"
@@ -1327,7 +1327,7 @@ Public ReadOnly Property InvoiceTransID_Status As String
             Return False
         End Get
     End Property
-    <VSEditor("tblDLInvoice", "OrderNo", 50)> _
+    <VSEditor("tblDLInvoice", "OrderNo", MaxLength:=50)> _
 Public ReadOnly Property InvoiceTransID_OrderNo As String
         Get
             If isDesignMode Then Return "(OrderNo Value)"
@@ -1361,7 +1361,7 @@ Public ReadOnly Property InvoiceTransID_OrderNo As String
             Return False
         End Get
     End Property
-    <VSEditor("tblDLInvoice", "InvoiceHeading", 255)> _
+    <VSEditor("tblDLInvoice", "InvoiceHeading", MaxLength:=255)> _
 Public ReadOnly Property InvoiceTransID_InvoiceHeading As String
         Get
             If isDesignMode Then Return "(InvoiceHeading Value)"
@@ -1544,7 +1544,7 @@ Public ReadOnly Property InvoiceTransID_InvoiceType As Byte?
             Return Me.Debtor_DebtorLK.DisplayName
         End Get
     End Property
-    <VSEditor("tblDebtor", "AccountNo", 30)> _
+    <VSEditor("tblDebtor", "AccountNo", MaxLength:=30)> _
 Public ReadOnly Property Debtor_AccountNo As String
         Get
             If isDesignMode Then Return "(AccountNo Value)"
@@ -1581,7 +1581,7 @@ Public ReadOnly Property Debtor_AccountNo As String
             Return False
         End Get
     End Property
-    <VSEditor("tblDebtor", "DebtorStatus", 1)> _
+    <VSEditor("tblDebtor", "DebtorStatus", MaxLength:=1)> _
 Public ReadOnly Property Debtor_DebtorStatus As String
         Get
             If isDesignMode Then Return "C"
@@ -1720,7 +1720,7 @@ Public ReadOnly Property Debtor_DebtAllowanceDate As Date?
             Return False
         End Get
     End Property
-    <VSEditor("tblDebtor", "DebtAllowanceNotes", 4000)> _
+    <VSEditor("tblDebtor", "DebtAllowanceNotes", MaxLength:=4000)> _
 Public ReadOnly Property Debtor_DebtAllowanceNotes As String
         Get
             If isDesignMode Then Return "(DebtAllowanceNotes Value)"
@@ -1754,7 +1754,7 @@ Public ReadOnly Property Debtor_DebtAllowanceNotes As String
             Return False
         End Get
     End Property
-    <VSEditor("tblDebtor", "DDSortCode", 8)> _
+    <VSEditor("tblDebtor", "DDSortCode", MaxLength:=8)> _
 Public ReadOnly Property Debtor_DDSortCode As String
         Get
             If isDesignMode Then Return "(DDSortCode Value)"
@@ -1788,7 +1788,7 @@ Public ReadOnly Property Debtor_DDSortCode As String
             Return False
         End Get
     End Property
-    <VSEditor("tblDebtor", "DDAccountNo", 8)> _
+    <VSEditor("tblDebtor", "DDAccountNo", MaxLength:=8)> _
 Public ReadOnly Property Debtor_DDAccountNo As String
         Get
             If isDesignMode Then Return "(DDAccountNo Value)"
@@ -1822,7 +1822,7 @@ Public ReadOnly Property Debtor_DDAccountNo As String
             Return False
         End Get
     End Property
-    <VSEditor("tblDebtor", "DDAccountName", 60)> _
+    <VSEditor("tblDebtor", "DDAccountName", MaxLength:=60)> _
 Public ReadOnly Property Debtor_DDAccountName As String
         Get
             If isDesignMode Then Return "(DDAccountName Value)"
@@ -1900,7 +1900,7 @@ Public ReadOnly Property Debtor_DDAmount As Decimal
             Return False
         End Get
     End Property
-    <VSEditor("tblDebtor", "DDRef", 50)> _
+    <VSEditor("tblDebtor", "DDRef", MaxLength:=50)> _
 Public ReadOnly Property Debtor_DDRef As String
         Get
             If isDesignMode Then Return "(DDRef Value)"
@@ -2025,7 +2025,7 @@ Public ReadOnly Property Debtor_GiftAidAgreementDate As Date?
             Return False
         End Get
     End Property
-    <VSEditor("tblContact", "ContactName", 100)> _
+    <VSEditor("tblContact", "ContactName", MaxLength:=100)> _
 Public ReadOnly Property Debtor_ContactName As String
         Get
             If isDesignMode Then Return "(ContactName Value)"
@@ -2127,7 +2127,7 @@ Public ReadOnly Property Debtor_ContactCategory As Integer
             Return False
         End Get
     End Property
-    <VSEditor("tblContact", "Title", 10)> _
+    <VSEditor("tblContact", "Title", MaxLength:=10)> _
 Public ReadOnly Property Debtor_Title As String
         Get
             If isDesignMode Then Return "(Title Value)"
@@ -2161,7 +2161,7 @@ Public ReadOnly Property Debtor_Title As String
             Return False
         End Get
     End Property
-    <VSEditor("tblContact", "FirstName", 30)> _
+    <VSEditor("tblContact", "FirstName", MaxLength:=30)> _
 Public ReadOnly Property Debtor_FirstName As String
         Get
             If isDesignMode Then Return "(FirstName Value)"
@@ -2195,7 +2195,7 @@ Public ReadOnly Property Debtor_FirstName As String
             Return False
         End Get
     End Property
-    <VSEditor("tblContact", "LastName", 30)> _
+    <VSEditor("tblContact", "LastName", MaxLength:=30)> _
 Public ReadOnly Property Debtor_LastName As String
         Get
             If isDesignMode Then Return "(LastName Value)"
@@ -2229,7 +2229,7 @@ Public ReadOnly Property Debtor_LastName As String
             Return False
         End Get
     End Property
-    <VSEditor("tblContact", "AddressLine1", 50)> _
+    <VSEditor("tblContact", "AddressLine1", MaxLength:=50)> _
 Public ReadOnly Property Debtor_AddressLine1 As String
         Get
             If isDesignMode Then Return "(AddressLine1 Value)"
@@ -2263,7 +2263,7 @@ Public ReadOnly Property Debtor_AddressLine1 As String
             Return False
         End Get
     End Property
-    <VSEditor("tblContact", "AddressLine2", 50)> _
+    <VSEditor("tblContact", "AddressLine2", MaxLength:=50)> _
 Public ReadOnly Property Debtor_AddressLine2 As String
         Get
             If isDesignMode Then Return "(AddressLine2 Value)"
@@ -2297,7 +2297,7 @@ Public ReadOnly Property Debtor_AddressLine2 As String
             Return False
         End Get
     End Property
-    <VSEditor("tblContact", "Town", 50)> _
+    <VSEditor("tblContact", "Town", MaxLength:=50)> _
 Public ReadOnly Property Debtor_Town As String
         Get
             If isDesignMode Then Return "(Town Value)"
@@ -2331,7 +2331,7 @@ Public ReadOnly Property Debtor_Town As String
             Return False
         End Get
     End Property
-    <VSEditor("tblContact", "County", 50)> _
+    <VSEditor("tblContact", "County", MaxLength:=50)> _
 Public ReadOnly Property Debtor_County As String
         Get
             If isDesignMode Then Return "(County Value)"
@@ -2365,7 +2365,7 @@ Public ReadOnly Property Debtor_County As String
             Return False
         End Get
     End Property
-    <VSEditor("tblContact", "PostCode", 10)> _
+    <VSEditor("tblContact", "PostCode", MaxLength:=10)> _
 Public ReadOnly Property Debtor_PostCode As String
         Get
             If isDesignMode Then Return "(PostCode Value)"
@@ -2399,7 +2399,7 @@ Public ReadOnly Property Debtor_PostCode As String
             Return False
         End Get
     End Property
-    <VSEditor("tblContact", "Email", 100)> _
+    <VSEditor("tblContact", "Email", MaxLength:=100)> _
 Public ReadOnly Property Debtor_Email As String
         Get
             If isDesignMode Then Return "(Email Value)"
@@ -2433,7 +2433,7 @@ Public ReadOnly Property Debtor_Email As String
             Return False
         End Get
     End Property
-    <VSEditor("tblContact", "Mobile1", 20)> _
+    <VSEditor("tblContact", "Mobile1", MaxLength:=20)> _
 Public ReadOnly Property Debtor_Mobile1 As String
         Get
             If isDesignMode Then Return "(Mobile1 Value)"
@@ -2467,7 +2467,7 @@ Public ReadOnly Property Debtor_Mobile1 As String
             Return False
         End Get
     End Property
-    <VSEditor("tblContact", "LandLine1", 20)> _
+    <VSEditor("tblContact", "LandLine1", MaxLength:=20)> _
 Public ReadOnly Property Debtor_LandLine1 As String
         Get
             If isDesignMode Then Return "(LandLine1 Value)"

@@ -38,7 +38,7 @@ Partial Public Class CentreViewModel
             If Not Me.UserGetLabelDsc("Manager_BackPayCode", desc) Then
                 ' The resource key is the bare column name, while the user label key carries the
                 ' Manager_ prefix. Keep both in step if the property is renamed.
-                desc = Tortenix.Core.ViewModels.EnsembleViewModel.GetTextString("BackPayCode", "Back Pay Code")
+                desc = Tortenix.ViewModels.EnsembleViewModel.GetTextString("BackPayCode", "Back Pay Code")
             End If
             Return desc
         End Get
@@ -100,7 +100,7 @@ Partial Public Class CentreViewModel
             Dim desc As String = ""
             'Overwrite with any user labels
             If Not Me.UserGetLabelDsc("Manager_SickPayCode", desc) Then
-                desc = Tortenix.Core.ViewModels.EnsembleViewModel.GetTextString("SickPayCode", "Sick Pay Code")
+                desc = Tortenix.ViewModels.EnsembleViewModel.GetTextString("SickPayCode", "Sick Pay Code")
             End If
             Return desc
         End Get
@@ -154,7 +154,7 @@ Partial Public Class CentreViewModel
             Dim desc As String = ""
             'Overwrite with any user labels
             If Not Me.UserGetLabelDsc("Manager_ExpensesCode", desc) Then
-                desc = Tortenix.Core.ViewModels.EnsembleViewModel.GetTextString("ExpensesCode", "Expenses Code")
+                desc = Tortenix.ViewModels.EnsembleViewModel.GetTextString("ExpensesCode", "Expenses Code")
             End If
             Return desc
         End Get
@@ -207,7 +207,7 @@ Partial Public Class CentreViewModel
             Dim desc As String = ""
             'Overwrite with any user labels
             If Not Me.UserGetLabelDsc("Manager_Area", desc) Then
-                desc = Tortenix.Core.ViewModels.EnsembleViewModel.GetTextString("Area", "Area")
+                desc = Tortenix.ViewModels.EnsembleViewModel.GetTextString("Area", "Area")
             End If
             Return desc
         End Get
@@ -258,7 +258,7 @@ Partial Public Class CentreViewModel
             Dim desc As String = ""
             'Overwrite with any user labels
             If Not Me.UserGetLabelDsc("Manager_Faculty", desc) Then
-                desc = Tortenix.Core.ViewModels.EnsembleViewModel.GetTextString("Faculty", "Faculty")
+                desc = Tortenix.ViewModels.EnsembleViewModel.GetTextString("Faculty", "Faculty")
             End If
             Return desc
         End Get
@@ -307,7 +307,7 @@ Partial Public Class CentreViewModel
             Dim desc As String = ""
             'Overwrite with any user labels
             If Not Me.UserGetLabelDsc("Manager_TeacherContract", desc) Then
-                desc = Tortenix.Core.ViewModels.EnsembleViewModel.GetTextString("TeacherContract", "Teacher Contract")
+                desc = Tortenix.ViewModels.EnsembleViewModel.GetTextString("TeacherContract", "Teacher Contract")
             End If
             Return desc
         End Get
@@ -356,7 +356,7 @@ Partial Public Class CentreViewModel
             Dim desc As String = ""
             'Overwrite with any user labels
             If Not Me.UserGetLabelDsc("Manager_LineManager", desc) Then
-                desc = Tortenix.Core.ViewModels.EnsembleViewModel.GetTextString("LineManager", "Line Manager")
+                desc = Tortenix.ViewModels.EnsembleViewModel.GetTextString("LineManager", "Line Manager")
             End If
             Return desc
         End Get
@@ -407,7 +407,7 @@ Partial Public Class CentreViewModel
             Dim desc As String = ""
             'Overwrite with any user labels
             If Not Me.UserGetLabelDsc("Manager_VisionModerator", desc) Then
-                desc = Tortenix.Core.ViewModels.EnsembleViewModel.GetTextString("VisionModerator", "Vision Moderator")
+                desc = Tortenix.ViewModels.EnsembleViewModel.GetTextString("VisionModerator", "Vision Moderator")
             End If
             Return desc
         End Get
@@ -453,7 +453,7 @@ Partial Public Class CentreViewModel
             Dim desc As String = ""
             'Overwrite with any user labels
             If Not Me.UserGetLabelDsc("Manager_VisionAdministrator", desc) Then
-                desc = Tortenix.Core.ViewModels.EnsembleViewModel.GetTextString("VisionAdministrator", "Vision Administrator")
+                desc = Tortenix.ViewModels.EnsembleViewModel.GetTextString("VisionAdministrator", "Vision Administrator")
             End If
             Return desc
         End Get
@@ -518,7 +518,7 @@ Partial Public Class CentreViewModel
             Dim desc As String = ""
             'Overwrite with any user labels
             If Not Me.UserGetLabelDsc("Manager_DBSCheck", desc) Then
-                desc = Tortenix.Core.ViewModels.EnsembleViewModel.GetTextString("DBSCheck", "DBSCheck")
+                desc = Tortenix.ViewModels.EnsembleViewModel.GetTextString("DBSCheck", "DBSCheck")
             End If
             Return desc
         End Get
@@ -581,7 +581,7 @@ Partial Public Class CentreViewModel
             Dim desc As String = ""
             'Overwrite with any user labels
             If Not Me.UserGetLabelDsc("Manager_DBSCheckSubmit", desc) Then
-                desc = Tortenix.Core.ViewModels.EnsembleViewModel.GetTextString("DBSCheckSubmit", "DBSCheck Submit")
+                desc = Tortenix.ViewModels.EnsembleViewModel.GetTextString("DBSCheckSubmit", "DBSCheck Submit")
             End If
             Return desc
         End Get
@@ -630,7 +630,7 @@ Partial Public Class CentreViewModel
             Dim desc As String = ""
             'Overwrite with any user labels
             If Not Me.UserGetLabelDsc("Manager_DBSCheckRef", desc) Then
-                desc = Tortenix.Core.ViewModels.EnsembleViewModel.GetTextString("DBSCheckRef", "DBSCheck Ref")
+                desc = Tortenix.ViewModels.EnsembleViewModel.GetTextString("DBSCheckRef", "DBSCheck Ref")
             End If
             Return desc
         End Get
@@ -694,7 +694,7 @@ Partial Public Class CentreViewModel
             Dim desc As String = ""
             'Overwrite with any user labels
             If Not Me.UserGetLabelDsc("Manager_DBSFormSentToContactDate", desc) Then
-                desc = Tortenix.Core.ViewModels.EnsembleViewModel.GetTextString("DBSFormSentToContactDate", "DBSForm Sent To Contact Date")
+                desc = Tortenix.ViewModels.EnsembleViewModel.GetTextString("DBSFormSentToContactDate", "DBSForm Sent To Contact Date")
             End If
             Return desc
         End Get
@@ -757,7 +757,7 @@ Partial Public Class CentreViewModel
             Dim desc As String = ""
             'Overwrite with any user labels
             If Not Me.UserGetLabelDsc("Manager_DBSFormReturnedFromContactDate", desc) Then
-                desc = Tortenix.Core.ViewModels.EnsembleViewModel.GetTextString("DBSFormReturnedFromContactDate", "DBSForm Returned From Contact Date")
+                desc = Tortenix.ViewModels.EnsembleViewModel.GetTextString("DBSFormReturnedFromContactDate", "DBSForm Returned From Contact Date")
             End If
             Return desc
         End Get
@@ -806,7 +806,7 @@ Partial Public Class CentreViewModel
             Dim desc As String = ""
             'Overwrite with any user labels
             If Not Me.UserGetLabelDsc("Manager_DBSCheckNotes", desc) Then
-                desc = Tortenix.Core.ViewModels.EnsembleViewModel.GetTextString("DBSCheckNotes", "DBSCheck Notes")
+                desc = Tortenix.ViewModels.EnsembleViewModel.GetTextString("DBSCheckNotes", "DBSCheck Notes")
             End If
             Return desc
         End Get
@@ -870,7 +870,7 @@ Partial Public Class CentreViewModel
             Dim desc As String = ""
             'Overwrite with any user labels
             If Not Me.UserGetLabelDsc("Manager_BOPAExpires", desc) Then
-                desc = Tortenix.Core.ViewModels.EnsembleViewModel.GetTextString("BOPAExpires", "BOPAExpires")
+                desc = Tortenix.ViewModels.EnsembleViewModel.GetTextString("BOPAExpires", "BOPAExpires")
             End If
             Return desc
         End Get
@@ -919,7 +919,7 @@ Partial Public Class CentreViewModel
             Dim desc As String = ""
             'Overwrite with any user labels
             If Not Me.UserGetLabelDsc("Manager_BOPALocalAuthority", desc) Then
-                desc = Tortenix.Core.ViewModels.EnsembleViewModel.GetTextString("BOPALocalAuthority", "BOPALocal Authority")
+                desc = Tortenix.ViewModels.EnsembleViewModel.GetTextString("BOPALocalAuthority", "BOPALocal Authority")
             End If
             Return desc
         End Get
@@ -968,7 +968,7 @@ Partial Public Class CentreViewModel
             Dim desc As String = ""
             'Overwrite with any user labels
             If Not Me.UserGetLabelDsc("Manager_NINumber", desc) Then
-                desc = Tortenix.Core.ViewModels.EnsembleViewModel.GetTextString("NINumber", "NINumber")
+                desc = Tortenix.ViewModels.EnsembleViewModel.GetTextString("NINumber", "NINumber")
             End If
             Return desc
         End Get
@@ -1023,7 +1023,7 @@ Partial Public Class CentreViewModel
             Dim desc As String = ""
             'Overwrite with any user labels
             If Not Me.UserGetLabelDsc("Manager_JobRole", desc) Then
-                desc = Tortenix.Core.ViewModels.EnsembleViewModel.GetTextString("JobRole", "Job Role")
+                desc = Tortenix.ViewModels.EnsembleViewModel.GetTextString("JobRole", "Job Role")
             End If
             Return desc
         End Get

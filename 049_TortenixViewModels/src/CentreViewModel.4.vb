@@ -527,7 +527,7 @@ Partial Public Class CentreViewModel : Inherits RecordCardBaseViewModel(Of Centr
     ''' Returns the inherited ToolBarItems unchanged; which tools show is decided per key in
     ''' ShowToolBarTool.
     ''' </summary>
-    Public Overrides Function DefineMenuToolBar() As ObservableCollection(Of ToolBarItem)
+    Public Overrides Function DefineMenuToolBar() As List(Of ToolBarItem)
         Return ToolBarItems
     End Function
 #End Region

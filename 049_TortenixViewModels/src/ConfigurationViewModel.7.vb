@@ -124,7 +124,7 @@ Partial Public Class ConfigurationViewModel
     End Property
 
  
-    Public Overrides Function DefineMenuToolBar() As ObservableCollection(Of ToolBarItem)
+    Public Overrides Function DefineMenuToolBar() As List(Of ToolBarItem)
 
         ' The base toolbar is built first, so the separator and the Generate button are appended
         ' after its items.

@@ -720,7 +720,7 @@ Partial Public Class ContactActivityItemViewModel
         End Get
     End Property
 
-    Public Overrides Sub DefineMenuToolBar()
+    Public Overrides Function DefineMenuToolBar() As List(Of ToolBarItem)
         ' The base items are added first, so the close button follows them in the toolbar.
         MyBase.DefineMenuToolBar()
 
@@ -732,7 +732,8 @@ Partial Public Class ContactActivityItemViewModel
         .ButtonPath = "M24.924996,11.23L24.947995,15.483001 27.086001,13.368001z M23.591992,8.062L28.955005,13.368001 23.650992,18.614002 23.625993,14.032001 17.169978,14.032001 17.169978,12.637001 23.617993,12.637001z M1.4129638,2.1409988L1.4129638,25.334007 12.008973,29.859001 12.008973,6.6670005z M0,0L0.19799804,0.084999087 20.31,0.084999087 20.31,5.3550002 18.896975,5.3550002 18.896975,1.498001 3.5059814,1.498001 13.421998,5.7319991 13.421998,24.929001 18.896975,24.929001 18.896975,21.173002 20.31,21.173002 20.31,26.342003 13.421998,26.342003 13.421998,32 0.17199707,26.342003 0,26.342003 0,26.268005 0,0.084999087z",
         .ToolBarItemVisibleAction = Function() ShowToolBarTool("CloseDisplay")
         })
-    End Sub
+        Return ToolBarItems
+    End Function
 
     ''' <summary>
     ''' This returns the base answer unchanged, including Nothing. The value is Boolean?, so Nothing

@@ -23,23 +23,6 @@ Partial Public Class ContactViewModel
 
 #Region "Tab Pages"
 
-    ''' <summary>
-    ''' Plain sequential tab positions (Contact = 0 … Zendevio = 9), not bit flags. Role
-    ''' membership is tested against TabEnums instead, so these values and their order need not
-    ''' match that enum or the load order below.
-    ''' </summary>
-    Public Enum TabIndexEnum
-        Contact
-        User
-        Debtor
-        School
-        Centre
-        Teacher
-        Booker
-        Pupil
-        Repairer
-        Zendevio
-    End Enum
 
 
 #End Region

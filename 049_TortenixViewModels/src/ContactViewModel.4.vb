@@ -154,10 +154,6 @@ Partial Public Class ContactViewModel
         End Get
     End Property
 
-    Enum ContactDisplayModeEnum
-        SelectMode
-        EditMode
-    End Enum
     Property ContactDisplayMode As ContactDisplayModeEnum
         Get
             Return m_ContactDisplayMode

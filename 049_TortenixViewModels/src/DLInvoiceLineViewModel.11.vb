@@ -466,7 +466,7 @@ Partial Public Class DLInvoiceLineViewModel
         Return True
     End Function
 
-    Public Overrides Sub DefineMenuToolBar()
+    Public Overrides Function DefineMenuToolBar() As List(Of ToolBarItem)
         ' The base items are added first, so the mode-specific items below follow them in the
         ' toolbar.
         MyBase.DefineMenuToolBar()
@@ -518,7 +518,8 @@ Partial Public Class DLInvoiceLineViewModel
 
         End Select
 
-    End Sub
+        Return ToolBarItems
+    End Function
 
     Protected Overrides Function OKToSave() As ServerReplyContext
         Dim ReplyContext As New ServerReplyContext

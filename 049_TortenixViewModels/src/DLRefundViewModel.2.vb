@@ -134,7 +134,7 @@ Partial Public Class DLRefundViewModel
         End Get
     End Property
 
-    <VSEditor(TableName:="tblDLRefund", FieldName:="AuthorisedBy")>
+    <VSEditor("tblDLRefund", "AuthorisedBy")>
     Public Property AuthorisedBy As Guid?
         Get
             If Bootstrapper.isDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
@@ -410,7 +410,7 @@ Partial Public Class DLRefundViewModel
         End Get
     End Property
 
-    <VSEditor(TableName:="tblDebtor", FieldName:="AccountNo", MaxLength:=30)>
+    <VSEditor("tblDebtor", "AccountNo", MaxLength:=30)>
     ReadOnly Property Debtor_AccountNo As String
         Get
             If Bootstrapper.isDesignMode Then Return "(AccountNo Value)"
@@ -451,7 +451,7 @@ Partial Public Class DLRefundViewModel
         End Get
     End Property
 
-    <VSEditor(TableName:="tblDebtor", FieldName:="DebtorStatus", MaxLength:=1)>
+    <VSEditor("tblDebtor", "DebtorStatus", MaxLength:=1)>
     ReadOnly Property Debtor_DebtorStatus As String
         Get
             If Bootstrapper.isDesignMode Then Return "C"
@@ -511,7 +511,7 @@ Partial Public Class DLRefundViewModel
         End Get
     End Property
 
-    <VSEditor(TableName:="tblDebtor", FieldName:="DebtAllowance")>
+    <VSEditor("tblDebtor", "DebtAllowance")>
     ReadOnly Property Debtor_DebtAllowance As Boolean
         Get
             If Bootstrapper.isDesignMode Then Return Nothing
@@ -550,7 +550,7 @@ Partial Public Class DLRefundViewModel
         End Get
     End Property
 
-    <VSEditor(TableName:="tblDebtor", FieldName:="DebtAllowanceDate")>
+    <VSEditor("tblDebtor", "DebtAllowanceDate")>
     ReadOnly Property Debtor_DebtAllowanceDate As Date?
         Get
             If Bootstrapper.isDesignMode Then Return "01-Jan-2000"
@@ -601,7 +601,7 @@ Partial Public Class DLRefundViewModel
         End Get
     End Property
 
-    <VSEditor(TableName:="tblDebtor", FieldName:="DebtAllowanceNotes", MaxLength:=4000)>
+    <VSEditor("tblDebtor", "DebtAllowanceNotes", MaxLength:=4000)>
     ReadOnly Property Debtor_DebtAllowanceNotes As String
         Get
             If Bootstrapper.isDesignMode Then Return "(DebtAllowanceNotes Value)"
@@ -640,7 +640,7 @@ Partial Public Class DLRefundViewModel
         End Get
     End Property
 
-    <VSEditor(TableName:="tblDebtor", FieldName:="DDSortCode", MaxLength:=8)>
+    <VSEditor("tblDebtor", "DDSortCode", MaxLength:=8)>
     ReadOnly Property Debtor_DDSortCode As String
         Get
             If Bootstrapper.isDesignMode Then Return "(DDSortCode Value)"
@@ -679,7 +679,7 @@ Partial Public Class DLRefundViewModel
         End Get
     End Property
 
-    <VSEditor(TableName:="tblDebtor", FieldName:="DDAccountNo", MaxLength:=8)>
+    <VSEditor("tblDebtor", "DDAccountNo", MaxLength:=8)>
     ReadOnly Property Debtor_DDAccountNo As String
         Get
             If Bootstrapper.isDesignMode Then Return "(DDAccountNo Value)"
@@ -718,7 +718,7 @@ Partial Public Class DLRefundViewModel
         End Get
     End Property
 
-    <VSEditor(TableName:="tblDebtor", FieldName:="DDAccountName", MaxLength:=60)>
+    <VSEditor("tblDebtor", "DDAccountName", MaxLength:=60)>
     ReadOnly Property Debtor_DDAccountName As String
         Get
             If Bootstrapper.isDesignMode Then Return "(DDAccountName Value)"
@@ -757,7 +757,7 @@ Partial Public Class DLRefundViewModel
         End Get
     End Property
 
-    <VSEditor(TableName:="tblDebtor", FieldName:="DDAmount")>
+    <VSEditor("tblDebtor", "DDAmount")>
     ReadOnly Property Debtor_DDAmount As Decimal
         Get
             If Bootstrapper.isDesignMode Then Return 1
@@ -812,7 +812,7 @@ Partial Public Class DLRefundViewModel
         End Get
     End Property
 
-    <VSEditor(TableName:="tblDebtor", FieldName:="DDRef", MaxLength:=50)>
+    <VSEditor("tblDebtor", "DDRef", MaxLength:=50)>
     ReadOnly Property Debtor_DDRef As String
         Get
             If Bootstrapper.isDesignMode Then Return "(DDRef Value)"
@@ -851,7 +851,7 @@ Partial Public Class DLRefundViewModel
         End Get
     End Property
 
-    <VSEditor(TableName:="tblDebtor", FieldName:="DDStartDate")>
+    <VSEditor("tblDebtor", "DDStartDate")>
     ReadOnly Property Debtor_DDStartDate As Date?
         Get
             If Bootstrapper.isDesignMode Then Return "01-Jan-2000"

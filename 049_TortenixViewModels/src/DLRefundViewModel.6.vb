@@ -361,7 +361,7 @@ Partial Public Class DLRefundViewModel
     ''' Adds the required command tools to the MenuToolBar.
     ''' </summary>
     ''' <remarks></remarks>
-    Public Overrides Sub DefineMenuToolBar()
+    Public Overrides Function DefineMenuToolBar() As List(Of ToolBarItem)
 
         ' The base tools are added first; the tools below are appended only when authorising.
         MyBase.DefineMenuToolBar()
@@ -381,7 +381,8 @@ Partial Public Class DLRefundViewModel
         End Select
 
 
-    End Sub
+        Return ToolBarItems
+    End Function
 
     ''' <summary>
     ''' Returns true if the specified tool should be visisble.

@@ -112,7 +112,7 @@ Public Class DataPointEventViewModelCollection
                 RaisePropertyChanged("vmFilteredList")
             End If
         End If
-        GetItem = ServerReply
+        Return ServerReply
     End Function
 
     Public Async Function GetItemsByDataPoint(DataPoint As System.Guid) As Task(Of ServerModelListReplyContext(Of DataPointEventModel))
@@ -123,7 +123,7 @@ Public Class DataPointEventViewModelCollection
         If IsDependancyViewModel = False Then
             LookupsLoaded = Await LoadLookups()
         End If
-        GetItemsByDataPoint = ServerReply
+        Return ServerReply
     End Function
 
     Public Async Function GetItemsByContactID(ContactID As System.Guid) As Task(Of ServerModelListReplyContext(Of DataPointEventModel))
@@ -133,7 +133,7 @@ Public Class DataPointEventViewModelCollection
         If IsDependancyViewModel = False Then
             LookupsLoaded = Await LoadLookups()
         End If
-        GetItemsByContactID = ServerReply
+        Return ServerReply
     End Function
 
     Public Overrides Async Function LoadLookups() As Task(Of Boolean)
@@ -199,7 +199,7 @@ Public Class DataPointEventViewModelCollection
             ' failed.
             If ParentRecordCardViewModel IsNot Nothing Then ParentRecordCardViewModel.UpdateProgress += 1
         End If
-        UpdateListAsync = Success
+        Return Success
     End Function
 
 

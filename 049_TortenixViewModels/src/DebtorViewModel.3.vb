@@ -282,7 +282,7 @@ Partial Public Class DebtorViewModel
 		End Select
 	End Sub
 
-    Public Overrides Function DefineMenuToolBar() As ObservableCollection(Of ToolBarItem)
+    Public Overrides Function DefineMenuToolBar() As List(Of ToolBarItem)
         Dim ToolBarItems As ObservableCollection(Of ToolBarItem)
         ' This class's ShowToolBarTool is passed in as the callback, so the finance items'
         ' visibility goes through the override above. They are appended after the items already

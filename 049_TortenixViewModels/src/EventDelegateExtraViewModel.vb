@@ -3642,7 +3642,7 @@ Partial Public Class EventDelegateExtraViewModel
 				Reply.ResultInformation = ""
 				Reply.Success = False
 				Reply.ErrorContext = New ErrorContext(String.Format("EventDelegateExtra with ID {0} not found", Me.ID), "", "")
-				GetItem = Reply.ToServerReplyContext
+				Return Reply.ToServerReplyContext
 				Exit Function
 			End If
 			' Order matters: the model is set before linked tables and AfterGetItem run, the empty
@@ -3656,7 +3656,7 @@ Partial Public Class EventDelegateExtraViewModel
 		End If
 		' On a failed reply the current model is left unchanged and the reply is returned as it
 		' came.
-		GetItem = Reply.ToServerReplyContext
+		Return Reply.ToServerReplyContext
 	End Function
 #End Region
 #Region " Save "
@@ -3686,7 +3686,7 @@ Partial Public Class EventDelegateExtraViewModel
 			' an exception from it still propagates.
 			Await Me.UpdateLKData(EventDelegateExtraProxy)
 		End If
-		Save = Reply
+		Return Reply
 	End Function
 	Public Async Function UpdateLKData(ByVal EventDelegateExtraProxy As EventDelegateExtraProxy) As Task
 		Dim syncEventDelegateExtra As syncEventDelegateExtraModel

@@ -59,8 +59,8 @@ Partial Public Class EventDelegateViewModel
     ''' The schema field and maximum length given to the editor must stay in step with the
     ''' tblDiscountCode column.
     ''' </summary>
-    <VSEditor(Schema:="tblDiscountCode",
-              Field:="DiscountCodeDsc",
+    <VSEditor("tblDiscountCode",
+              "DiscountCodeDsc",
               MaxLength:=255)>
     Public ReadOnly Property [DiscountCodeID_DiscountCodeDsc] As String
         Get
@@ -104,8 +104,8 @@ Partial Public Class EventDelegateViewModel
             Return False
         End Get
     End Property
-    <VSEditor(Schema:="tblDiscountCode",
-              Field:="DiscountCodeType",
+    <VSEditor("tblDiscountCode",
+              "DiscountCodeType",
               MaxLength:=1)>
     Public ReadOnly Property [DiscountCodeID_DiscountCodeType] As String
         Get
@@ -174,8 +174,8 @@ Partial Public Class EventDelegateViewModel
             Return False
         End Get
     End Property
-    <VSEditor(Schema:="tblDiscountCode",
-              Field:="DiscountCodeValue")>
+    <VSEditor("tblDiscountCode",
+              "DiscountCodeValue")>
     Public ReadOnly Property [DiscountCodeID_DiscountCodeValue] As [Decimal]
         Get
             If Bootstrapper.isDesignMode Then Return 1
@@ -234,8 +234,8 @@ Partial Public Class EventDelegateViewModel
             Return False
         End Get
     End Property
-    <VSEditor(Schema:="tblDiscountCode",
-              Field:="NoOfUses")>
+    <VSEditor("tblDiscountCode",
+              "NoOfUses")>
     Public ReadOnly Property [DiscountCodeID_NoOfUses] As Integer
         Get
             If Bootstrapper.isDesignMode Then Return 1
@@ -278,8 +278,8 @@ Partial Public Class EventDelegateViewModel
             Return False
         End Get
     End Property
-    <VSEditor(Schema:="tblDiscountCode",
-              Field:="NoUsed")>
+    <VSEditor("tblDiscountCode",
+              "NoUsed")>
     Public ReadOnly Property [DiscountCodeID_NoUsed] As Integer
         Get
             If Bootstrapper.isDesignMode Then Return 1
@@ -322,8 +322,8 @@ Partial Public Class EventDelegateViewModel
             Return False
         End Get
     End Property
-    <VSEditor(Schema:="tblDiscountCode",
-              Field:="Email",
+    <VSEditor("tblDiscountCode",
+              "Email",
               MaxLength:=100)>
     Public ReadOnly Property [DiscountCodeID_Email] As String
         Get
@@ -365,8 +365,8 @@ Partial Public Class EventDelegateViewModel
             Return False
         End Get
     End Property
-    <VSEditor(Schema:="tblDiscountCode",
-              Field:="ServiceType")>
+    <VSEditor("tblDiscountCode",
+              "ServiceType")>
     Public ReadOnly Property [DiscountCodeID_ServiceType] As Guid?
         Get
             ' The design-mode value has a value, so HasValue-based visibility shows the field in
@@ -413,8 +413,8 @@ Partial Public Class EventDelegateViewModel
             Return False
         End Get
     End Property
-    <VSEditor(Schema:="tblDiscountCode",
-              Field:="ActivitySection")>
+    <VSEditor("tblDiscountCode",
+              "ActivitySection")>
     Public ReadOnly Property [DiscountCodeID_ActivitySection] As Guid?
         Get
             If Bootstrapper.isDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
@@ -456,8 +456,8 @@ Partial Public Class EventDelegateViewModel
             Return False
         End Get
     End Property
-    <VSEditor(Schema:="tblDiscountCode",
-              Field:="ActivityLevel")>
+    <VSEditor("tblDiscountCode",
+              "ActivityLevel")>
     Public ReadOnly Property [DiscountCodeID_ActivityLevel] As Guid?
         Get
             If Bootstrapper.isDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
@@ -499,8 +499,8 @@ Partial Public Class EventDelegateViewModel
             Return False
         End Get
     End Property
-    <VSEditor(Schema:="tblDiscountCode",
-              Field:="Audition")>
+    <VSEditor("tblDiscountCode",
+              "Audition")>
     Public ReadOnly Property [DiscountCodeID_Audition] As Guid?
         Get
             If Bootstrapper.isDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
@@ -542,8 +542,8 @@ Partial Public Class EventDelegateViewModel
             Return False
         End Get
     End Property
-    <VSEditor(Schema:="tblDiscountCode",
-              Field:="ExamSession")>
+    <VSEditor("tblDiscountCode",
+              "ExamSession")>
     Public ReadOnly Property [DiscountCodeID_ExamSession] As Guid?
         Get
             If Bootstrapper.isDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
@@ -585,8 +585,8 @@ Partial Public Class EventDelegateViewModel
             Return False
         End Get
     End Property
-    <VSEditor(Schema:="tblDiscountCode",
-              Field:="EventID")>
+    <VSEditor("tblDiscountCode",
+              "EventID")>
     Public ReadOnly Property [DiscountCodeID_EventID] As Guid?
         Get
             If Bootstrapper.isDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
@@ -628,8 +628,8 @@ Partial Public Class EventDelegateViewModel
             Return False
         End Get
     End Property
-    <VSEditor(Schema:="tblDiscountCode",
-              Field:="Archive")>
+    <VSEditor("tblDiscountCode",
+              "Archive")>
     Public ReadOnly Property [DiscountCodeID_Archive] As Boolean
         Get
             If Bootstrapper.isDesignMode Then Return False
@@ -768,8 +768,8 @@ Partial Public Class EventDelegateViewModel
     ''' <summary>
     ''' Corresponds to BursaryDsc in the Bursary Table
     ''' </summary>
-    <VSEditor(Schema:="tblBursary",
-              Field:="BursaryDsc",
+    <VSEditor("tblBursary",
+              "BursaryDsc",
               MaxLength:=50)>
     Public ReadOnly Property [Bursary1_BursaryDsc] As String
         Get
@@ -823,8 +823,8 @@ Partial Public Class EventDelegateViewModel
     ''' <summary>
     ''' Corresponds to Archive in the Bursary Table
     ''' </summary>
-    <VSEditor(Schema:="tblBursary",
-              Field:="Archive")>
+    <VSEditor("tblBursary",
+              "Archive")>
     Public ReadOnly Property [Bursary1_Archive] As Boolean
         Get
             If Bootstrapper.isDesignMode Then Return False

@@ -150,7 +150,7 @@ Partial Public Class EventEvidenceViewModel
         End Get
     End Property
 
-    <VSEditor("tblEventEvidence", "EventEvidenceDsc", 255)>
+    <VSEditor("tblEventEvidence", "EventEvidenceDsc", MaxLength:=255)>
     Public Property EventEvidenceDsc() As String
         Get
             If isDesignMode Then
@@ -207,7 +207,7 @@ Partial Public Class EventEvidenceViewModel
         End Get
     End Property
 
-    <VSEditor("tblEventEvidence", "MediaType", 255)>
+    <VSEditor("tblEventEvidence", "MediaType", MaxLength:=255)>
     Public Property MediaType() As String
         Get
             If isDesignMode Then
@@ -260,7 +260,7 @@ Partial Public Class EventEvidenceViewModel
         End Get
     End Property
 
-    <VSEditor("tblEventEvidence", "FileExtension", 10)>
+    <VSEditor("tblEventEvidence", "FileExtension", MaxLength:=10)>
     Public Property FileExtension() As String
         Get
             If isDesignMode Then
@@ -312,7 +312,7 @@ Partial Public Class EventEvidenceViewModel
         End Get
     End Property
 
-    <VSEditor("tblEventEvidence", "LinkURL", 255)>
+    <VSEditor("tblEventEvidence", "LinkURL", MaxLength:=255)>
     Public Property LinkURL() As String
         Get
             If isDesignMode Then
@@ -741,7 +741,7 @@ Partial Public Class EventEvidenceViewModel
         End Get
     End Property
 
-    <VSEditor("tblEventDelegate", "Status", 1)>
+    <VSEditor("tblEventDelegate", "Status", MaxLength:=1)>
     Public ReadOnly Property EventDelegate_Status() As String
         Get
             If isDesignMode Then
@@ -952,7 +952,7 @@ Partial Public Class EventEvidenceViewModel
         End Get
     End Property
 
-    <VSEditor("tblEventDelegate", "LeaveRequestInfo", 1000)>
+    <VSEditor("tblEventDelegate", "LeaveRequestInfo", MaxLength:=1000)>
     Public ReadOnly Property EventDelegate_LeaveRequestInfo() As String
         Get
             If isDesignMode Then
@@ -987,7 +987,7 @@ Partial Public Class EventEvidenceViewModel
         End Get
     End Property
 
-    <VSEditor("tblEventDelegate", "LeaveReasonInfo", 1000)>
+    <VSEditor("tblEventDelegate", "LeaveReasonInfo", MaxLength:=1000)>
     Public ReadOnly Property EventDelegate_LeaveReasonInfo() As String
         Get
             If isDesignMode Then
@@ -1099,7 +1099,7 @@ Partial Public Class EventEvidenceViewModel
         End Get
     End Property
 
-    <VSEditor("tblEventDelegate", "ApplicationRef", 20)>
+    <VSEditor("tblEventDelegate", "ApplicationRef", MaxLength:=20)>
     Public ReadOnly Property EventDelegate_ApplicationRef() As String
         Get
             If isDesignMode Then
@@ -2093,7 +2093,7 @@ Partial Public Class EventEvidenceViewModel
         End Get
     End Property
 
-    <VSEditor("tblEventDelegate", "ChangeRequestInfo", 1000)>
+    <VSEditor("tblEventDelegate", "ChangeRequestInfo", MaxLength:=1000)>
     Public ReadOnly Property EventDelegate_ChangeRequestInfo() As String
         Get
             If isDesignMode Then
@@ -2132,7 +2132,7 @@ Partial Public Class EventEvidenceViewModel
     ''' The attribute names tblEvent, but the value still comes from the booking lookup like the
     ''' fields above.
     ''' </summary>
-    <VSEditor("tblEvent", "EventDsc", 100)>
+    <VSEditor("tblEvent", "EventDsc", MaxLength:=100)>
     Public ReadOnly Property EventDelegate_EventDsc() As String
         Get
             If isDesignMode Then
@@ -2204,7 +2204,7 @@ Partial Public Class EventEvidenceViewModel
     ''' <summary>
     ''' The attribute names tblContact, but the value is read from the booking lookup.
     ''' </summary>
-    <VSEditor("tblContact", "FirstName", 30)>
+    <VSEditor("tblContact", "FirstName", MaxLength:=30)>
     Public ReadOnly Property EventDelegate_FirstName() As String
         Get
             If isDesignMode Then
@@ -2239,7 +2239,7 @@ Partial Public Class EventEvidenceViewModel
         End Get
     End Property
 
-    <VSEditor("tblContact", "LastName", 30)>
+    <VSEditor("tblContact", "LastName", MaxLength:=30)>
     Public ReadOnly Property EventDelegate_LastName() As String
         Get
             If isDesignMode Then

@@ -21,7 +21,7 @@ Partial Public Class EventPaymentViewModel
     ''' sibling properties (_Formatted, _Label, _IsChecked, _Visible, _ToolTip) all derive from
     ''' it and keep no state of their own.
     ''' </summary>
-    <VSEditor(EnsembleModel.Names.tblEventPayment, EventPaymentModel.Names.PaymentDate2)>
+    <VSEditor(Names.tblEventPayment, Names.PaymentDate2)>
     Public Property PaymentDate2() As Nullable(Of Date)
 
 #Region " Property_Get may be promoted to a separate file "
@@ -210,7 +210,7 @@ Partial Public Class EventPaymentViewModel
     ''' Same rules as PaymentDate2: a design-mode sample date, Nothing when ItemModel or the
     ''' date is absent, and a setter that marks the record modified even for an unchanged value.
     ''' </summary>
-    <VSEditor(EnsembleModel.Names.tblEventPayment, EventPaymentModel.Names.PaymentDate3)>
+    <VSEditor(Names.tblEventPayment, Names.PaymentDate3)>
     Public Property PaymentDate3() As Nullable(Of Date)
 
 #Region " Property_Get may be promoted to a separate file "
@@ -352,7 +352,7 @@ Partial Public Class EventPaymentViewModel
     ''' <summary>
     ''' Same rules as PaymentDate2, applied to the fourth date.
     ''' </summary>
-    <VSEditor(EnsembleModel.Names.tblEventPayment, EventPaymentModel.Names.PaymentDate4)>
+    <VSEditor(Names.tblEventPayment, Names.PaymentDate4)>
     Public Property PaymentDate4() As Nullable(Of Date)
 
 #Region " Property_Get may be promoted to a separate file "
@@ -491,7 +491,7 @@ Partial Public Class EventPaymentViewModel
     ''' <summary>
     ''' Same rules as PaymentDate2, applied to the fifth date.
     ''' </summary>
-    <VSEditor(EnsembleModel.Names.tblEventPayment, EventPaymentModel.Names.PaymentDate5)>
+    <VSEditor(Names.tblEventPayment, Names.PaymentDate5)>
     Public Property PaymentDate5() As Nullable(Of Date)
 
 #Region " Property_Get may be promoted to a separate file "
@@ -630,7 +630,7 @@ Partial Public Class EventPaymentViewModel
     ''' <summary>
     ''' Same rules as PaymentDate2, applied to the sixth date.
     ''' </summary>
-    <VSEditor(EnsembleModel.Names.tblEventPayment, EventPaymentModel.Names.PaymentDate6)>
+    <VSEditor(Names.tblEventPayment, Names.PaymentDate6)>
     Public Property PaymentDate6() As Nullable(Of Date)
 
 #Region " Property_Get may be promoted to a separate file "
@@ -769,7 +769,7 @@ Partial Public Class EventPaymentViewModel
     ''' <summary>
     ''' Same rules as PaymentDate2, applied to the seventh date.
     ''' </summary>
-    <VSEditor(EnsembleModel.Names.tblEventPayment, EventPaymentModel.Names.PaymentDate7)>
+    <VSEditor(Names.tblEventPayment, Names.PaymentDate7)>
     Public Property PaymentDate7() As Nullable(Of Date)
 
 #Region " Property_Get may be promoted to a separate file "
@@ -908,7 +908,7 @@ Partial Public Class EventPaymentViewModel
     ''' <summary>
     ''' Same rules as PaymentDate2, applied to the eighth date.
     ''' </summary>
-    <VSEditor(EnsembleModel.Names.tblEventPayment, EventPaymentModel.Names.PaymentDate8)>
+    <VSEditor(Names.tblEventPayment, Names.PaymentDate8)>
     Public Property PaymentDate8() As Nullable(Of Date)
 
 #Region " Property_Get may be promoted to a separate file "

@@ -51,7 +51,7 @@ Partial Public Class EventViewModel
     Public Overrides Async Function GetItem(ID As Guid, Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
         ' The other overload loads whatever Me.ID holds, so the ID must be stored first.
         Me.ID = ID
-        GetItem = Await GetItem(IncludeDependantsMask)
+        Return Await GetItem(IncludeDependantsMask)
     End Function
 
 
@@ -60,7 +60,7 @@ Partial Public Class EventViewModel
         Me.IncludeDependantsMask = IncludeDependantsMask
         ' If no update is required, this returns an empty reply and nothing is reloaded.
         If Not UpdateRequired() Then
-            GetItem = New ServerReplyContext
+            Return New ServerReplyContext
             Exit Function
         End If
 
@@ -89,7 +89,7 @@ Partial Public Class EventViewModel
             ' record marked as modified.
             Modified = False
         End If
-        GetItem = ModelContext.ToServerReplyContext
+        Return ModelContext.ToServerReplyContext
     End Function
 
 
@@ -102,10 +102,10 @@ Partial Public Class EventViewModel
                     LKViewModel = ModelContext.ModelList(0)
                     Await LoadLookups()
                 End If
-                GetLookupItem = ModelContext
+                Return ModelContext
             End Using
         Else
-            GetLookupItem = New ServerReplyContext
+            Return New ServerReplyContext
         End If
     End Function
 
@@ -113,7 +113,7 @@ Partial Public Class EventViewModel
         Dim ReplyContext As ServerReplyContext
         ReplyContext = OKToSave()
         If Not ReplyContext.Success Then
-            Save = ReplyContext
+            Return ReplyContext
             Exit Function
         End If
 
@@ -124,7 +124,7 @@ Partial Public Class EventViewModel
 
         If Not ReplyContext.Success Then
             EndScreenUpdate()
-            Save = ReplyContext
+            Return ReplyContext
             Exit Function
         End If
 
@@ -133,7 +133,7 @@ Partial Public Class EventViewModel
         ' An unchanged model skips the server call and returns the hook's successful reply.
         If Not ItemModel.IsAddedOrModifiedOrDeleted() Then
             EndScreenUpdate()
-            Save = ReplyContext
+            Return ReplyContext
             Exit Function
         End If
 
@@ -144,7 +144,7 @@ Partial Public Class EventViewModel
 
         If Not ReplyContext.Success Then
             EndScreenUpdate()
-            Save = ReplyContext
+            Return ReplyContext
             Exit Function
         End If
 
@@ -158,7 +158,7 @@ Partial Public Class EventViewModel
 
         If Not ReplyContext.Success Then
             EndScreenUpdate()
-            Save = ReplyContext
+            Return ReplyContext
             Exit Function
         End If
 
@@ -175,7 +175,7 @@ Partial Public Class EventViewModel
         ' pending edits for a retry.
         Me.ItemModel.AcceptAllChanges()
         EndScreenUpdate()
-        Save = ReplyContext
+        Return ReplyContext
     End Function
 
 End Class

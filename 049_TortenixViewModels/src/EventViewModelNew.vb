@@ -87,7 +87,7 @@ Partial Public Class EventViewModel
         Return oReply
     End Function
 
-    Public Overrides Function DefineMenuToolBar() As ObservableCollection(Of ToolBarItem)
+    Public Overrides Function DefineMenuToolBar() As List(Of ToolBarItem)
         ' The base call fills ToolBarItems and its return value is unused. The append order sets
         ' the order of the tools: base tools, then delegate tools, then finance tools.
         MyBase.DefineMenuToolBar()

@@ -339,7 +339,7 @@ Public Class ExamBoardViewModel
         IncludeDependantsMask = 1
     End Sub
 
-    Public Overrides Function DefineMenuToolBar() As System.Collections.ObjectModel.ObservableCollection(Of ToolBarItem)
+    Public Overrides Function DefineMenuToolBar() As List(Of ToolBarItem)
         ' The base call fills ToolBarItems first. The keys added here must match the cases in
         ' ShowToolBarTool and ProcessCommandAsync.
         MyBase.DefineMenuToolBar()

@@ -44,7 +44,7 @@ Partial Public Class ExamSessionApplicantViewModel
                                   label)) Then
         ' Only the two-letter language code is passed, so "en" covers en-GB and en-US alike, and
         ' regional variants share one string.
-        label = EnsembleViewModel.GetTextString("DDAmount", Globalization.CultureInfo.CurrentUICulture.TwoLetterISOLanguageName, "DDAmount")
+        label = EnsembleViewModel.GetTextString("DDAmount", "DDAmount")
       End If
       Return label
     End Get
@@ -96,7 +96,7 @@ Partial Public Class ExamSessionApplicantViewModel
       Dim label As String = ""
       If (Not UserGetLabelDsc("Debtor_DDRef",
                                   label)) Then
-        label = EnsembleViewModel.GetTextString("DDRef", Globalization.CultureInfo.CurrentUICulture.TwoLetterISOLanguageName, "DDRef")
+        label = EnsembleViewModel.GetTextString("DDRef", "DDRef")
       End If
       Return label
     End Get
@@ -160,7 +160,7 @@ Partial Public Class ExamSessionApplicantViewModel
       Dim label As String = ""
       If (Not UserGetLabelDsc("Debtor_DDStartDate",
                                   label)) Then
-        label = EnsembleViewModel.GetTextString("DDStartDate", Globalization.CultureInfo.CurrentUICulture.TwoLetterISOLanguageName, "DDStart Date")
+        label = EnsembleViewModel.GetTextString("DDStartDate", "DDStart Date")
       End If
       Return label
     End Get
@@ -221,7 +221,7 @@ Partial Public Class ExamSessionApplicantViewModel
       Dim label As String = ""
       If (Not UserGetLabelDsc("Debtor_GiftAidAgreementDate",
                                   label)) Then
-        label = EnsembleViewModel.GetTextString("GiftAidAgreementDate", Globalization.CultureInfo.CurrentUICulture.TwoLetterISOLanguageName, "Gift Aid Agreement Date")
+        label = EnsembleViewModel.GetTextString("GiftAidAgreementDate", "Gift Aid Agreement Date")
       End If
       Return label
     End Get
@@ -266,7 +266,7 @@ Partial Public Class ExamSessionApplicantViewModel
       Dim label As String = ""
       If (Not UserGetLabelDsc("Debtor_ContactName",
                                   label)) Then
-        label = EnsembleViewModel.GetTextString("ContactName", Globalization.CultureInfo.CurrentUICulture.TwoLetterISOLanguageName, "Contact Name")
+        label = EnsembleViewModel.GetTextString("ContactName", "Contact Name")
       End If
       Return label
     End Get
@@ -312,7 +312,7 @@ Partial Public Class ExamSessionApplicantViewModel
       Dim label As String = ""
       If (Not UserGetLabelDsc("Debtor_Individual",
                                   label)) Then
-        label = EnsembleViewModel.GetTextString("Individual", Globalization.CultureInfo.CurrentUICulture.TwoLetterISOLanguageName, "Individual")
+        label = EnsembleViewModel.GetTextString("Individual", "Individual")
       End If
       Return label
     End Get
@@ -359,7 +359,7 @@ Partial Public Class ExamSessionApplicantViewModel
       Dim label As String = ""
       If (Not UserGetLabelDsc("Debtor_ContactCategory",
                                   label)) Then
-        label = EnsembleViewModel.GetTextString("ContactCategory", Globalization.CultureInfo.CurrentUICulture.TwoLetterISOLanguageName, "Contact Category")
+        label = EnsembleViewModel.GetTextString("ContactCategory", "Contact Category")
       End If
       Return label
     End Get
@@ -406,7 +406,7 @@ Partial Public Class ExamSessionApplicantViewModel
       Dim label As String = ""
       If (Not UserGetLabelDsc("Debtor_Title",
                                   label)) Then
-        label = EnsembleViewModel.GetTextString("Title", Globalization.CultureInfo.CurrentUICulture.TwoLetterISOLanguageName, "Title")
+        label = EnsembleViewModel.GetTextString("Title", "Title")
       End If
       Return label
     End Get
@@ -451,7 +451,7 @@ Partial Public Class ExamSessionApplicantViewModel
       Dim label As String = ""
       If (Not UserGetLabelDsc("Debtor_FirstName",
                                   label)) Then
-        label = EnsembleViewModel.GetTextString("FirstName", Globalization.CultureInfo.CurrentUICulture.TwoLetterISOLanguageName, "First Name")
+        label = EnsembleViewModel.GetTextString("FirstName", "First Name")
       End If
       Return label
     End Get
@@ -496,7 +496,7 @@ Partial Public Class ExamSessionApplicantViewModel
       Dim label As String = ""
       If (Not UserGetLabelDsc("Debtor_LastName",
                                   label)) Then
-        label = EnsembleViewModel.GetTextString("LastName", Globalization.CultureInfo.CurrentUICulture.TwoLetterISOLanguageName, "Last Name")
+        label = EnsembleViewModel.GetTextString("LastName", "Last Name")
       End If
       Return label
     End Get
@@ -541,7 +541,7 @@ Partial Public Class ExamSessionApplicantViewModel
       Dim label As String = ""
       If (Not UserGetLabelDsc("Debtor_AddressLine1",
                                   label)) Then
-        label = EnsembleViewModel.GetTextString("AddressLine1", Globalization.CultureInfo.CurrentUICulture.TwoLetterISOLanguageName, "Address Line 1")
+        label = EnsembleViewModel.GetTextString("AddressLine1", "Address Line 1")
       End If
       Return label
     End Get
@@ -585,7 +585,7 @@ Partial Public Class ExamSessionApplicantViewModel
       Dim label As String = ""
       If (Not UserGetLabelDsc("Debtor_AddressLine2",
                                   label)) Then
-        label = EnsembleViewModel.GetTextString("AddressLine2", Globalization.CultureInfo.CurrentUICulture.TwoLetterISOLanguageName, "Address Line 2")
+        label = EnsembleViewModel.GetTextString("AddressLine2", "Address Line 2")
       End If
       Return label
     End Get
@@ -630,7 +630,7 @@ Partial Public Class ExamSessionApplicantViewModel
       Dim label As String = ""
       If (Not UserGetLabelDsc("Debtor_Town",
                                   label)) Then
-        label = EnsembleViewModel.GetTextString("Town", Globalization.CultureInfo.CurrentUICulture.TwoLetterISOLanguageName, "Town")
+        label = EnsembleViewModel.GetTextString("Town", "Town")
       End If
       Return label
     End Get
@@ -675,7 +675,7 @@ Partial Public Class ExamSessionApplicantViewModel
       Dim label As String = ""
       If (Not UserGetLabelDsc("Debtor_County",
                                   label)) Then
-        label = EnsembleViewModel.GetTextString("County", Globalization.CultureInfo.CurrentUICulture.TwoLetterISOLanguageName, "County")
+        label = EnsembleViewModel.GetTextString("County", "County")
       End If
       Return label
     End Get
@@ -720,7 +720,7 @@ Partial Public Class ExamSessionApplicantViewModel
       Dim label As String = ""
       If (Not UserGetLabelDsc("Debtor_PostCode",
                                   label)) Then
-        label = EnsembleViewModel.GetTextString("PostCode", Globalization.CultureInfo.CurrentUICulture.TwoLetterISOLanguageName, "Post Code")
+        label = EnsembleViewModel.GetTextString("PostCode", "Post Code")
       End If
       Return label
     End Get
@@ -765,7 +765,7 @@ Partial Public Class ExamSessionApplicantViewModel
       Dim label As String = ""
       If (Not UserGetLabelDsc("Debtor_Email",
                                   label)) Then
-        label = EnsembleViewModel.GetTextString("Email", Globalization.CultureInfo.CurrentUICulture.TwoLetterISOLanguageName, "Email")
+        label = EnsembleViewModel.GetTextString("Email", "Email")
       End If
       Return label
     End Get
@@ -810,7 +810,7 @@ Partial Public Class ExamSessionApplicantViewModel
       Dim label As String = ""
       If (Not UserGetLabelDsc("Debtor_Mobile1",
                                   label)) Then
-        label = EnsembleViewModel.GetTextString("Mobile1", Globalization.CultureInfo.CurrentUICulture.TwoLetterISOLanguageName, "Mobile 1")
+        label = EnsembleViewModel.GetTextString("Mobile1", "Mobile 1")
       End If
       Return label
     End Get
@@ -855,7 +855,7 @@ Partial Public Class ExamSessionApplicantViewModel
       Dim label As String = ""
       If (Not UserGetLabelDsc("Debtor_LandLine1",
                                   label)) Then
-        label = EnsembleViewModel.GetTextString("LandLine1", Globalization.CultureInfo.CurrentUICulture.TwoLetterISOLanguageName, "Land Line 1")
+        label = EnsembleViewModel.GetTextString("LandLine1", "Land Line 1")
       End If
       Return label
     End Get
@@ -902,7 +902,7 @@ Partial Public Class ExamSessionApplicantViewModel
       Dim label As String = ""
       If (Not UserGetLabelDsc("Debtor_ZendevioContactID",
                                   label)) Then
-        label = EnsembleViewModel.GetTextString("ZendevioContactID", Globalization.CultureInfo.CurrentUICulture.TwoLetterISOLanguageName, "Zendevio Contact ID")
+        label = EnsembleViewModel.GetTextString("ZendevioContactID", "Zendevio Contact ID")
       End If
       Return label
     End Get
@@ -949,7 +949,7 @@ Partial Public Class ExamSessionApplicantViewModel
       Dim label As String = ""
       If (Not UserGetLabelDsc("Debtor_BlockAllCommunication",
                                   label)) Then
-        label = EnsembleViewModel.GetTextString("BlockAllCommunication", Globalization.CultureInfo.CurrentUICulture.TwoLetterISOLanguageName, "Block All Communication")
+        label = EnsembleViewModel.GetTextString("BlockAllCommunication", "Block All Communication")
       End If
       Return label
     End Get
@@ -994,7 +994,7 @@ Partial Public Class ExamSessionApplicantViewModel
       Dim label As String = ""
       If (Not UserGetLabelDsc("Debtor_Archive",
                                   label)) Then
-        label = EnsembleViewModel.GetTextString("Archive", Globalization.CultureInfo.CurrentUICulture.TwoLetterISOLanguageName, "Archive")
+        label = EnsembleViewModel.GetTextString("Archive", "Archive")
       End If
       Return label
     End Get

@@ -113,7 +113,7 @@ Partial Public Class ExamSessionViewModel
         Return tempReply
     End Function
 
-    Public Overrides Function DefineMenuToolBar() As System.Collections.ObjectModel.ObservableCollection(Of ToolBarItem)
+    Public Overrides Function DefineMenuToolBar() As List(Of ToolBarItem)
         MyBase.DefineMenuToolBar()
 
         'Add the Applicant ToolBar

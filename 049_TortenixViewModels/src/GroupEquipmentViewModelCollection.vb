@@ -213,7 +213,7 @@ Public Class GroupEquipmentViewModelCollection
 		If sync_update_list.Count > 0 Then
 			ServerReply = Await proxy.UpdateGroupEquipmentListToSyncAsync(True, sync_update_list, False)
 			If Not ServerReply.Success Then
-				UpdateListAsync = ServerReply
+				Return ServerReply
 				Exit Function
 			End If
 		End If
@@ -221,7 +221,7 @@ Public Class GroupEquipmentViewModelCollection
 		If delete_list.Count > 0 Then
 			ServerReply = Await proxy.DeleteGroupEquipmentListToSyncAsync(True, delete_list, False)
 			If Not ServerReply.Success Then
-				UpdateListAsync = ServerReply
+				Return ServerReply
 				Exit Function
 			End If
 		End If

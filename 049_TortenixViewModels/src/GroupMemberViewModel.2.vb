@@ -22,7 +22,7 @@ Partial Public Class GroupMemberViewModel
     End Get
   End Property
 
-  <VSEditor("tblGroupMember", "Notes", , , , , , , 255)>
+  <VSEditor("tblGroupMember", "Notes", MaxLength:=255)>
   Public Property Notes As String
     Get
       ' Design mode returns a fixed placeholder so the designer can render without a model.
@@ -397,7 +397,7 @@ Partial Public Class GroupMemberViewModel
     End Get
   End Property
 
-  <VSEditor("tblGroupMember", "ApplicationRef", , , , , , , 20)>
+  <VSEditor("tblGroupMember", "ApplicationRef", MaxLength:=20)>
   Public Property ApplicationRef As String
     Get
       If Bootstrapper.isDesignMode = True Then Return "(ApplicationRef Value)"
@@ -483,7 +483,7 @@ Partial Public Class GroupMemberViewModel
     End Get
   End Property
 
-  <VSEditor("tblGroupMember", "AdditionalInformationXML", , , , , , , 10000)>
+  <VSEditor("tblGroupMember", "AdditionalInformationXML", MaxLength:=10000)>
   Public Property AdditionalInformationXML As String
     Get
       If Bootstrapper.isDesignMode = True Then Return "(AdditionalInformationXML Value)"
@@ -753,7 +753,7 @@ Partial Public Class GroupMemberViewModel
     End Get
   End Property
 
-  <VSEditor("tblGroupMember", "Tags", , , , , , , 4000)>
+  <VSEditor("tblGroupMember", "Tags", MaxLength:=4000)>
   Public Property Tags As String
     Get
       If Bootstrapper.isDesignMode = True Then Return "(Tags Value)"

@@ -76,7 +76,7 @@ Partial Public Class GroupMemberViewModel
             ' The hook key carries the PupilID_ prefix, but the text string lookup uses the bare
             ' field name with an English fallback.
             If Not UserGetLabelDsc("PupilID_LastName", l) Then
-                l = Core.ViewModels.EnsembleViewModel.GetTextString("LastName", "Last Name" )
+                l = EnsembleViewModel.GetTextString("LastName", "Last Name" )
             End If
             Return l
         End Get
@@ -124,7 +124,7 @@ Partial Public Class GroupMemberViewModel
             Dim l As String = ""
             ' A user label takes precedence over the text string lookup.
             If Not UserGetLabelDsc("PupilID_DietaryNeeds", l) Then
-                l = Core.ViewModels.EnsembleViewModel.GetTextString("DietaryNeeds", "Dietary Needs" )
+                l = EnsembleViewModel.GetTextString("DietaryNeeds", "Dietary Needs" )
             End If
             Return l
         End Get
@@ -166,7 +166,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim l As String = ""
             If Not UserGetLabelDsc("PupilID_MedicalNotes", l) Then
-                l = Core.ViewModels.EnsembleViewModel.GetTextString("MedicalNotes", "Medical Notes" )
+                l = EnsembleViewModel.GetTextString("MedicalNotes", "Medical Notes" )
             End If
             Return l
         End Get
@@ -221,7 +221,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim l As String = ""
             If Not UserGetLabelDsc("PupilID_MedicalInformationXML", l) Then
-                l = Core.ViewModels.EnsembleViewModel.GetTextString("MedicalInformationXML", "Medical Information XML" )
+                l = EnsembleViewModel.GetTextString("MedicalInformationXML", "Medical Information XML" )
             End If
             Return l
         End Get
@@ -264,7 +264,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim l As String = ""
             If Not UserGetLabelDsc("PupilID_UPID", l) Then
-                l = Core.ViewModels.EnsembleViewModel.GetTextString("UPID", "UPID" )
+                l = EnsembleViewModel.GetTextString("UPID", "UPID" )
             End If
             Return l
         End Get
@@ -307,7 +307,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim l As String = ""
             If Not UserGetLabelDsc("PupilID_FreeSchoolMeals", l) Then
-                l = Core.ViewModels.EnsembleViewModel.GetTextString("FreeSchoolMeals", "Free School Meals" )
+                l = EnsembleViewModel.GetTextString("FreeSchoolMeals", "Free School Meals" )
             End If
             Return l
         End Get
@@ -349,7 +349,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim l As String = ""
             If Not UserGetLabelDsc("PupilID_SEN", l) Then
-                l = Core.ViewModels.EnsembleViewModel.GetTextString("SEN", "SEN" )
+                l = EnsembleViewModel.GetTextString("SEN", "SEN" )
             End If
             Return l
         End Get
@@ -390,7 +390,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim l As String = ""
             If Not UserGetLabelDsc("PupilID_LookedAfterChild", l) Then
-                l = Core.ViewModels.EnsembleViewModel.GetTextString("LookedAfterChild", "Looked After Child" )
+                l = EnsembleViewModel.GetTextString("LookedAfterChild", "Looked After Child" )
             End If
             Return l
         End Get
@@ -431,7 +431,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim l As String = ""
             If Not UserGetLabelDsc("PupilID_Adult", l) Then
-                l = Core.ViewModels.EnsembleViewModel.GetTextString("Adult", "Adult" )
+                l = EnsembleViewModel.GetTextString("Adult", "Adult" )
             End If
             Return l
         End Get
@@ -471,7 +471,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim l As String = ""
             If Not UserGetLabelDsc("PupilID_DisabilityNote", l) Then
-                l = Core.ViewModels.EnsembleViewModel.GetTextString("DisabilityNote", "Disability Note" )
+                l = EnsembleViewModel.GetTextString("DisabilityNote", "Disability Note" )
             End If
             Return l
         End Get
@@ -518,7 +518,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim l As String = ""
             If Not UserGetLabelDsc("PupilID_Disability1", l) Then
-                l = Core.ViewModels.EnsembleViewModel.GetTextString("Disability1", "Disability 1" )
+                l = EnsembleViewModel.GetTextString("Disability1", "Disability 1" )
             End If
             Return l
         End Get
@@ -560,7 +560,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim l As String = ""
             If Not UserGetLabelDsc("PupilID_Disability2", l) Then
-                l = Core.ViewModels.EnsembleViewModel.GetTextString("Disability2", "Disability 2" )
+                l = EnsembleViewModel.GetTextString("Disability2", "Disability 2" )
             End If
             Return l
         End Get
@@ -601,7 +601,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim l As String = ""
             If Not UserGetLabelDsc("PupilID_Disability3", l) Then
-                l = Core.ViewModels.EnsembleViewModel.GetTextString("Disability3", "Disability 3" )
+                l = EnsembleViewModel.GetTextString("Disability3", "Disability 3" )
             End If
             Return l
         End Get
@@ -641,7 +641,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim l As String = ""
             If Not UserGetLabelDsc("PupilID_Disability4", l) Then
-                l = Core.ViewModels.EnsembleViewModel.GetTextString("Disability4", "Disability 4" )
+                l = EnsembleViewModel.GetTextString("Disability4", "Disability 4" )
             End If
             Return l
         End Get
@@ -681,7 +681,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim l As String = ""
             If Not UserGetLabelDsc("PupilID_Disability5", l) Then
-                l = Core.ViewModels.EnsembleViewModel.GetTextString("Disability5", "Disability 5" )
+                l = EnsembleViewModel.GetTextString("Disability5", "Disability 5" )
             End If
             Return l
         End Get
@@ -721,7 +721,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim l As String = ""
             If Not UserGetLabelDsc("PupilID_Disability6", l) Then
-                l = Core.ViewModels.EnsembleViewModel.GetTextString("Disability6", "Disability 6" )
+                l = EnsembleViewModel.GetTextString("Disability6", "Disability 6" )
             End If
             Return l
         End Get
@@ -761,7 +761,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim l As String = ""
             If Not UserGetLabelDsc("PupilID_Disability7", l) Then
-                l = Core.ViewModels.EnsembleViewModel.GetTextString("Disability7", "Disability 7" )
+                l = EnsembleViewModel.GetTextString("Disability7", "Disability 7" )
             End If
             Return l
         End Get
@@ -801,7 +801,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim l As String = ""
             If Not UserGetLabelDsc("PupilID_Disability8", l) Then
-                l = Core.ViewModels.EnsembleViewModel.GetTextString("Disability8", "Disability 8" )
+                l = EnsembleViewModel.GetTextString("Disability8", "Disability 8" )
             End If
             Return l
         End Get
@@ -843,7 +843,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim l As String = ""
             If Not UserGetLabelDsc("PupilID_SchoolYearOffset", l) Then
-                l = Core.ViewModels.EnsembleViewModel.GetTextString("SchoolYearOffset", "School Year Offset" )
+                l = EnsembleViewModel.GetTextString("SchoolYearOffset", "School Year Offset" )
             End If
             Return l
         End Get
@@ -913,7 +913,7 @@ Partial Public Class GroupMemberViewModel
             Dim l As String = ""
             ' A user label takes precedence over the text string lookup keyed by BeenInCare.
             If Not UserGetLabelDsc("PupilID_BeenInCare", l) Then
-                l = Core.ViewModels.EnsembleViewModel.GetTextString("BeenInCare", "Been In Care" )
+                l = EnsembleViewModel.GetTextString("BeenInCare", "Been In Care" )
             End If
             Return l
         End Get

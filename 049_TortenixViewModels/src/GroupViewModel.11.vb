@@ -636,7 +636,7 @@ Protected Overrides Function OKToSave() As ServerReplyContext
 End Function
 
 
-Public Overrides Function DefineMenuToolBar() As Collections.ObjectModel.ObservableCollection(Of ToolBarItem)
+Public Overrides Function DefineMenuToolBar() As List(Of ToolBarItem)
 
     MyBase.DefineMenuToolBar()
 

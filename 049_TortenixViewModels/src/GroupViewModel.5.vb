@@ -84,7 +84,7 @@ Partial Public Class GroupViewModel
         End Get
     End Property
 
-    <VSEditor(Table:="tblVATCode", ColumnName:="VATCodeDsc", maxLength:=30)>
+    <VSEditor("tblVATCode", "VATCodeDsc", maxLength:=30)>
     Public ReadOnly Property VATCode_VATCodeDsc As String
         Get
             If Bootstrapper.isDesignMode Then Return "(VATCodeDsc Value)"
@@ -136,7 +136,7 @@ Partial Public Class GroupViewModel
         End Get
     End Property
 
-    <VSEditor(Table:="tblVATCode", ColumnName:="VATRate")>
+    <VSEditor("tblVATCode", "VATRate")>
     Public ReadOnly Property VATCode_VATRate As Single
         Get
             ' Design mode returns a non-zero rate so the View/Edit check in
@@ -182,7 +182,7 @@ Partial Public Class GroupViewModel
         End Get
     End Property
 
-    <VSEditor(Table:="tblVATCode", ColumnName:="Archive")>
+    <VSEditor("tblVATCode", "Archive")>
     Public ReadOnly Property VATCode_Archive As Boolean
         Get
             ' Return Nothing from a Boolean gives False, so an unlinked VAT code reads as not
@@ -262,7 +262,7 @@ Partial Public Class GroupViewModel
         End Get
     End Property
 
-    <VSEditor(Table:="tblContact", ColumnName:="LastName", MaxLength:=30)>
+    <VSEditor("tblContact", "LastName", MaxLength:=30)>
     Public ReadOnly Property TeacherID_LastName As String
         Get
             If Bootstrapper.isDesignMode Then Return "(LastName Value)"
@@ -304,7 +304,7 @@ Partial Public Class GroupViewModel
         End Get
     End Property
 
-    <VSEditor(Table:="tblTeacher", ColumnName:="DateStarted")>
+    <VSEditor("tblTeacher", "DateStarted")>
     Public ReadOnly Property TeacherID_DateStarted As Date?
         Get
             ' Design mode returns a fixed sample date, so the formatted and visibility properties
@@ -366,7 +366,7 @@ Partial Public Class GroupViewModel
         End Get
     End Property
 
-    <VSEditor(Table:="tblTeacher", ColumnName:="DateFinished")>
+    <VSEditor("tblTeacher", "DateFinished")>
     Public ReadOnly Property TeacherID_DateFinished As Date?
         Get
             If Bootstrapper.isDesignMode Then Return #1/1/2000#
@@ -423,7 +423,7 @@ Partial Public Class GroupViewModel
         End Get
     End Property
 
-    <VSEditor(Table:="tblTeacher", ColumnName:="PayReference", MaxLength:=20)>
+    <VSEditor("tblTeacher", "PayReference", MaxLength:=20)>
     Public ReadOnly Property TeacherID_PayReference As String
         Get
             If Bootstrapper.isDesignMode Then Return "(PayReference Value)"
@@ -463,7 +463,7 @@ Partial Public Class GroupViewModel
         End Get
     End Property
 
-    <VSEditor(Table:="tblTeacher", ColumnName:="ContractBasis")>
+    <VSEditor("tblTeacher", "ContractBasis")>
     Public ReadOnly Property TeacherID_ContractBasis As Integer
         Get
             ' Return Nothing from an Integer gives 0, so with no linked teacher the value is 0 and
@@ -532,7 +532,7 @@ Partial Public Class GroupViewModel
     End Property
 
 
-    <VSEditor(Table:="tblTeacher", ColumnName:="QualifiedTeacher")>
+    <VSEditor("tblTeacher", "QualifiedTeacher")>
     Public ReadOnly Property TeacherID_QualifiedTeacher As Boolean
         Get
             If Bootstrapper.isDesignMode Then Return Nothing
@@ -573,7 +573,7 @@ Partial Public Class GroupViewModel
             Return False  'set for the user
         End Get
     End Property
-    <VSEditor(Table:="tblTeacher", ColumnName:="DfEENo", maxLength:=12)>
+    <VSEditor("tblTeacher", "DfEENo", maxLength:=12)>
     Public ReadOnly Property TeacherID_DfEENo As String
         Get
             If Bootstrapper.isDesignMode Then Return "(DfEENo Value)"
@@ -614,7 +614,7 @@ Partial Public Class GroupViewModel
     End Property
 
 
-    <VSEditor(Table:="tblTeacher", ColumnName:="TravelBase", maxLength:=30)>
+    <VSEditor("tblTeacher", "TravelBase", maxLength:=30)>
     Public ReadOnly Property TeacherID_TravelBase As String
         Get
             If Bootstrapper.isDesignMode Then Return "(TravelBase Value)"
@@ -655,7 +655,7 @@ Partial Public Class GroupViewModel
     End Property
 
 
-    <VSEditor(Table:="tblTeacher", ColumnName:="StdPayCode", maxLength:=10)>
+    <VSEditor("tblTeacher", "StdPayCode", maxLength:=10)>
     Public ReadOnly Property TeacherID_StdPayCode As String
         Get
             If Bootstrapper.isDesignMode Then Return "(StdPayCode Value)"
@@ -696,7 +696,7 @@ Partial Public Class GroupViewModel
     End Property
 
 
-    <VSEditor(Table:="tblTeacher", ColumnName:="BackPayCode", maxLength:=10)>
+    <VSEditor("tblTeacher", "BackPayCode", maxLength:=10)>
     Public ReadOnly Property TeacherID_BackPayCode As String
         Get
             If Bootstrapper.isDesignMode Then Return "(BackPayCode Value)"
@@ -736,7 +736,7 @@ Partial Public Class GroupViewModel
         End Get
     End Property
 
-    <VSEditor(Table:="tblTeacher", ColumnName:="SickPayCode", maxLength:=10)>
+    <VSEditor("tblTeacher", "SickPayCode", maxLength:=10)>
     Public ReadOnly Property TeacherID_SickPayCode As String
         Get
             If Bootstrapper.isDesignMode Then Return "(SickPayCode Value)"
@@ -777,7 +777,7 @@ Partial Public Class GroupViewModel
     End Property
 
 
-    <VSEditor(Table:="tblTeacher", ColumnName:="ExpensesCode", maxLength:=10)>
+    <VSEditor("tblTeacher", "ExpensesCode", maxLength:=10)>
     Public ReadOnly Property TeacherID_ExpensesCode As String
         Get
             If Bootstrapper.isDesignMode Then Return "(ExpensesCode Value)"
@@ -817,7 +817,7 @@ Partial Public Class GroupViewModel
         End Get
     End Property
 
-    <VSEditor(Table:="tblTeacher", ColumnName:="Area")>
+    <VSEditor("tblTeacher", "Area")>
     Public ReadOnly Property TeacherID_Area As Guid?
         Get
             If Bootstrapper.isDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")

@@ -840,11 +840,4 @@ Partial Public Class HireViewModel
     End Property
 
 
-    Partial Public Class HireViewModelCollection
-        Inherits ViewModelCollection(Of HireViewModel)
-
-
-    End Class
-
-
 End Class

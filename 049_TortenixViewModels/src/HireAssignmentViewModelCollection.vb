@@ -147,7 +147,7 @@ Public Class HireAssignmentViewModelCollection
                 RaisePropertyChanged("vmFilteredList")
             End If
         End If
-        GetItem = ServerReply
+        Return ServerReply
     End Function
 
     Public Async Function GetItemsByHireID(ByVal HireID As Guid) As Task(Of ServerModelListReplyContext(Of HireAssignmentModel))
@@ -157,7 +157,7 @@ Public Class HireAssignmentViewModelCollection
         If IsDependancyViewModel = False Then
             LookupsLoaded = Await LoadLookups()
         End If
-        GetItemsByHireID = ServerReply
+        Return ServerReply
     End Function
 
     Public Async Function GetItemsByResourceID(ByVal ResourceID As Guid) As Task(Of ServerModelListReplyContext(Of HireAssignmentModel))
@@ -167,7 +167,7 @@ Public Class HireAssignmentViewModelCollection
         If IsDependancyViewModel = False Then
             LookupsLoaded = Await LoadLookups()
         End If
-        GetItemsByResourceID = ServerReply
+        Return ServerReply
     End Function
 
     ''' <summary>
@@ -207,14 +207,14 @@ Public Class HireAssignmentViewModelCollection
         If syncHireAssignmentModelList.Count > 0 Then
             ServerReply = Await DataProxy.UpdateHireAssignmentListToSyncAsync(True, syncHireAssignmentModelList, False)
             If Not ServerReply.Success Then
-                UpdateListAsync = ServerReply
+                Return ServerReply
                 Exit Function
             End If
         End If
         If DeleteylncHireAssignmentModelList.Count > 0 Then
             ServerReply = Await DataProxy.DeleteHireAssignmentListToSyncAsync(True, DeleteylncHireAssignmentModelList, False)
             If Not ServerReply.Success Then
-                UpdateListAsync = ServerReply
+                Return ServerReply
                 Exit Function
             End If
         End If
@@ -244,7 +244,7 @@ Public Class HireAssignmentViewModelCollection
                 ParentRecordCardViewModel.UpdateProgress += 1
             End If
         End If
-        UpdateListAsync = ServerReply
+        Return ServerReply
     End Function
 
     ''' <summary>
@@ -277,7 +277,7 @@ Public Class HireAssignmentViewModelCollection
         ' Only vmFilteredList is raised here, not vmList.
         RaisePropertyChanged("vmFilteredList")
         SetSelected(-1, True)
-        LoadAssignmentsByResourceAsync = coll
+        Return coll
     End Function
 
 #End Region

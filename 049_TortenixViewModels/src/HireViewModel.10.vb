@@ -130,7 +130,7 @@ Partial Public Class HireViewModel
   Public ReadOnly Property ActivityRate_ActivityRateDsc_Label As String
     Get
       Dim SafeLabel As String = ""
-      If Not UserGetLabelDsc("ActivityRate_ActivityRateDsc", SafeLabel) Then SafeLabel = EnsembleViewModel.GetTextString(ResourceKey:="ActivityRateDsc", DefaultString:="Activity Rate")
+      If Not UserGetLabelDsc("ActivityRate_ActivityRateDsc", SafeLabel) Then SafeLabel = EnsembleViewModel.GetTextString("ActivityRateDsc", "Activity Rate")
       Return SafeLabel
     End Get
   End Property
@@ -203,7 +203,7 @@ Partial Public Class HireViewModel
   Public ReadOnly Property ActivityRate_ActivityRateType_Label As String
     Get
       Dim SafeLabel As String = ""
-      If Not UserGetLabelDsc("ActivityRate_ActivityRateType", SafeLabel) Then SafeLabel = EnsembleViewModel.GetTextString(ResourceKey:="ActivityRateType", DefaultString:="Activity Rate Type")
+      If Not UserGetLabelDsc("ActivityRate_ActivityRateType", SafeLabel) Then SafeLabel = EnsembleViewModel.GetTextString("ActivityRateType", "Activity Rate Type")
       Return SafeLabel
     End Get
   End Property
@@ -266,7 +266,7 @@ Partial Public Class HireViewModel
   Public ReadOnly Property ActivityRate_ActivityRateChargeBasis_Label As String
     Get
       Dim SafeLabel As String = ""
-      If Not UserGetLabelDsc("ActivityRate_ActivityRateChargeBasis", SafeLabel) Then SafeLabel = EnsembleViewModel.GetTextString(ResourceKey:="ActivityRateChargeBasis", DefaultString:="Activity Rate Charge Basis")
+      If Not UserGetLabelDsc("ActivityRate_ActivityRateChargeBasis", SafeLabel) Then SafeLabel = EnsembleViewModel.GetTextString("ActivityRateChargeBasis", "Activity Rate Charge Basis")
       Return SafeLabel
     End Get
   End Property
@@ -307,7 +307,7 @@ Partial Public Class HireViewModel
   Public ReadOnly Property ActivityRate_Archive_Label As String
     Get
       Dim SafeLabel As String = ""
-      If Not UserGetLabelDsc("ActivityRate_Archive", SafeLabel) Then SafeLabel = EnsembleViewModel.GetTextString(ResourceKey:="Archive", DefaultString:="Archive")
+      If Not UserGetLabelDsc("ActivityRate_Archive", SafeLabel) Then SafeLabel = EnsembleViewModel.GetTextString("Archive", "Archive")
       Return SafeLabel
     End Get
   End Property
@@ -353,7 +353,7 @@ Partial Public Class HireViewModel
   Public ReadOnly Property PupilID_AddressLine2_Label As String
     Get
       Dim SafeLabel As String = ""
-      If Not UserGetLabelDsc("PupilID_AddressLine2", SafeLabel) Then SafeLabel = EnsembleViewModel.GetTextString(ResourceKey:="AddressLine2", DefaultString:="Address Line 2")
+      If Not UserGetLabelDsc("PupilID_AddressLine2", SafeLabel) Then SafeLabel = EnsembleViewModel.GetTextString("AddressLine2", "Address Line 2")
       Return SafeLabel
     End Get
   End Property
@@ -396,7 +396,7 @@ Partial Public Class HireViewModel
   Public ReadOnly Property PupilID_Town_Label As String
     Get
       Dim SafeLabel As String = ""
-      If Not UserGetLabelDsc("PupilID_Town", SafeLabel) Then SafeLabel = EnsembleViewModel.GetTextString(ResourceKey:="Town", DefaultString:="Town")
+      If Not UserGetLabelDsc("PupilID_Town", SafeLabel) Then SafeLabel = EnsembleViewModel.GetTextString("Town", "Town")
       Return SafeLabel
     End Get
   End Property
@@ -435,7 +435,7 @@ Partial Public Class HireViewModel
   Public ReadOnly Property PupilID_County_Label As String
     Get
       Dim SafeLabel As String = ""
-      If Not UserGetLabelDsc("PupilID_County", SafeLabel) Then SafeLabel = EnsembleViewModel.GetTextString(ResourceKey:="County", DefaultString:="County")
+      If Not UserGetLabelDsc("PupilID_County", SafeLabel) Then SafeLabel = EnsembleViewModel.GetTextString("County", "County")
       Return SafeLabel
     End Get
   End Property
@@ -474,7 +474,7 @@ Partial Public Class HireViewModel
   Public ReadOnly Property PupilID_PostCode_Label As String
     Get
       Dim SafeLabel As String = ""
-      If Not UserGetLabelDsc("PupilID_PostCode", SafeLabel) Then SafeLabel = EnsembleViewModel.GetTextString(ResourceKey:="PostCode", DefaultString:="Post Code")
+      If Not UserGetLabelDsc("PupilID_PostCode", SafeLabel) Then SafeLabel = EnsembleViewModel.GetTextString("PostCode", "Post Code")
       Return SafeLabel
     End Get
   End Property
@@ -513,7 +513,7 @@ Partial Public Class HireViewModel
   Public ReadOnly Property PupilID_CountryCode_Label As String
     Get
       Dim SafeLabel As String = ""
-      If Not UserGetLabelDsc("PupilID_CountryCode", SafeLabel) Then SafeLabel = EnsembleViewModel.GetTextString(ResourceKey:="CountryCode", DefaultString:="Country Code")
+      If Not UserGetLabelDsc("PupilID_CountryCode", SafeLabel) Then SafeLabel = EnsembleViewModel.GetTextString("CountryCode", "Country Code")
       Return SafeLabel
     End Get
   End Property
@@ -552,7 +552,7 @@ Partial Public Class HireViewModel
   Public ReadOnly Property PupilID_Email_Label As String
     Get
       Dim SafeLabel As String = ""
-      If Not UserGetLabelDsc("PupilID_Email", SafeLabel) Then SafeLabel = EnsembleViewModel.GetTextString(ResourceKey:="Email", DefaultString:="Email")
+      If Not UserGetLabelDsc("PupilID_Email", SafeLabel) Then SafeLabel = EnsembleViewModel.GetTextString("Email", "Email")
       Return SafeLabel
     End Get
   End Property
@@ -591,7 +591,7 @@ Partial Public Class HireViewModel
   Public ReadOnly Property PupilID_Mobile1_Label As String
     Get
       Dim SafeLabel As String = ""
-      If Not UserGetLabelDsc("PupilID_Mobile1", SafeLabel) Then SafeLabel = EnsembleViewModel.GetTextString(ResourceKey:="Mobile1", DefaultString:="Mobile 1")
+      If Not UserGetLabelDsc("PupilID_Mobile1", SafeLabel) Then SafeLabel = EnsembleViewModel.GetTextString("Mobile1", "Mobile 1")
       Return SafeLabel
     End Get
   End Property
@@ -630,7 +630,7 @@ Partial Public Class HireViewModel
   Public ReadOnly Property PupilID_LandLine1_Label As String
     Get
       Dim SafeLabel As String = ""
-      If Not UserGetLabelDsc("PupilID_LandLine1", SafeLabel) Then SafeLabel = EnsembleViewModel.GetTextString(ResourceKey:="LandLine1", DefaultString:="Land Line 1")
+      If Not UserGetLabelDsc("PupilID_LandLine1", SafeLabel) Then SafeLabel = EnsembleViewModel.GetTextString("LandLine1", "Land Line 1")
       Return SafeLabel
     End Get
   End Property
@@ -672,7 +672,7 @@ Partial Public Class HireViewModel
   Public ReadOnly Property PupilID_ZendevioContactID_Label As String
     Get
       Dim SafeLabel As String = ""
-      If Not UserGetLabelDsc("PupilID_ZendevioContactID", SafeLabel) Then SafeLabel = EnsembleViewModel.GetTextString(ResourceKey:="ZendevioContactID", DefaultString:="Zendevio Contact ID")
+      If Not UserGetLabelDsc("PupilID_ZendevioContactID", SafeLabel) Then SafeLabel = EnsembleViewModel.GetTextString("ZendevioContactID", "Zendevio Contact ID")
       Return SafeLabel
     End Get
   End Property
@@ -714,7 +714,7 @@ Partial Public Class HireViewModel
   Public ReadOnly Property PupilID_BlockAllCommunication_Label As String
     Get
       Dim SafeLabel As String = ""
-      If Not UserGetLabelDsc("PupilID_BlockAllCommunication", SafeLabel) Then SafeLabel = EnsembleViewModel.GetTextString(ResourceKey:="BlockAllCommunication", DefaultString:="Block All Communication")
+      If Not UserGetLabelDsc("PupilID_BlockAllCommunication", SafeLabel) Then SafeLabel = EnsembleViewModel.GetTextString("BlockAllCommunication", "Block All Communication")
       Return SafeLabel
     End Get
   End Property
@@ -754,7 +754,7 @@ Partial Public Class HireViewModel
   Public ReadOnly Property PupilID_Archive_Label As String
     Get
       Dim SafeLabel As String = ""
-      If Not UserGetLabelDsc("PupilID_Archive", SafeLabel) Then SafeLabel = EnsembleViewModel.GetTextString(ResourceKey:="Archive", DefaultString:="Archive")
+      If Not UserGetLabelDsc("PupilID_Archive", SafeLabel) Then SafeLabel = EnsembleViewModel.GetTextString("Archive", "Archive")
       Return SafeLabel
     End Get
   End Property

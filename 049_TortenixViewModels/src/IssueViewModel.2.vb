@@ -1200,7 +1200,6 @@ Partial Public Class IssueViewModel
 
 #Region "Private Methods"
 
-    Private Property vmLK As ObservableCollection(Of ILKIssueViewModel)
 
     ''' <summary>
     ''' Typed access to LKViewModel, which InitLookupViewModel sets to an LKIssueViewModel. The

@@ -472,7 +472,6 @@ Partial Public Class IssueViewModel
         End Set
     End Property
 
-    Public Property IssueEventViewModelCollection As IssueEventViewModelCollection
 
     Private Async Function InitAfterAttach() As Task
 

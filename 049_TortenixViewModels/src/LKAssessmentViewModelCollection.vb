@@ -4,7 +4,7 @@ Imports Tortenix.Models
 
 Imports Tortenix.Core
 Imports Tortenix.Core.ViewModels
-Imports Zendevio.ViewModels.EnsembleViewModel
+Imports Tortenix.ViewModels.EnsembleViewModel
 
 
 ''' <summary>

@@ -28,8 +28,8 @@ Public Class LKTuitionBillingViewModelCollection
                 ' rules below.
                 Dim CL As IEnumerable(Of LKTuitionBillingViewModel) = GetFilteredLKList()
                 If CL IsNot Nothing Then Return CL
-                If Zendevio.ViewModels.EnsembleViewModel.IncludeArchive Then Return vmLK.Take(Zendevio.ViewModels.EnsembleViewModel.LookupTakeNo)
-                Return vmLK.Where(Function(x) x.Archive = False).Take(Zendevio.ViewModels.EnsembleViewModel.LookupTakeNo)
+                If Tortenix.ViewModels.EnsembleViewModel.IncludeArchive Then Return vmLK.Take(Tortenix.ViewModels.EnsembleViewModel.LookupTakeNo)
+                Return vmLK.Where(Function(x) x.Archive = False).Take(Tortenix.ViewModels.EnsembleViewModel.LookupTakeNo)
             Catch ex As Exception
                 Return Nothing
             End Try

@@ -287,7 +287,7 @@ Public Class PupilActivityViewModelCollection
   ''' four buttons. Visibility is decided later, when each item's ToolBarItemVisibleAction calls
   ''' ShowToolBarTool.
   ''' </summary>
-  Public Overrides Function DefineMenuToolBar() As System.Collections.ObjectModel.ObservableCollection(Of Tortenix.Core.ViewModels.ToolBarItem)
+  Public Overrides Function DefineMenuToolBar() As List(Of Tortenix.Core.ViewModels.ToolBarItem)
     'Implemented for a consistent look and feel
     ToolBarItems.Add(New ToolBarItem With {.ToolBarItemKey = "EditPupil",
                                            .ToolBarToolTip = Language.GetLanguageString("EditPupil", "Edit details"),

@@ -8,7 +8,7 @@ Imports Tortenix.DataProxy
 Imports System.Data
 Imports Zendevio.Models
 
-Imports Zendevio.ViewModels.EnsembleViewModel
+Imports Tortenix.ViewModels.EnsembleViewModel
 
 Partial Public Class PupilExamViewModel
     Inherits ListModifyItemBaseViewModel

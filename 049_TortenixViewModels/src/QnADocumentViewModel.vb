@@ -1194,7 +1194,7 @@ Public Class QnADocumentViewModel
   End Function
 
 #Region "ToolBars"
-  Public Overrides Function DefineMenuToolBar() As ObservableCollection(Of ToolBarItem)
+  Public Overrides Function DefineMenuToolBar() As List(Of ToolBarItem)
     MyBase.DefineMenuToolBar()
     ToolBarItems.Add(New ToolBarItem() With {.ToolBarItemKey = "Sep1", .ToolBarItemType = ToolBarItem.ToolBarItemTypeEnum.Separator})
     ToolBarItems.Add(

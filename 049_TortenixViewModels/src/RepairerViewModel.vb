@@ -386,7 +386,7 @@ Public Class RepairerViewModel
     ''' the view model. This method is responsible for adding toolbar items to the viewmodel's
     ''' observable collection toolbaritems.
     ''' </summary>
-    Public Overrides Function DefineMenuToolBar() As ObservableCollection(Of ToolBarItem)
+    Public Overrides Function DefineMenuToolBar() As List(Of ToolBarItem)
         'Add here code to add your own toolbar buttons
         Return ToolBarItems
     End Function

@@ -1962,7 +1962,7 @@ Public Class ResourceGroupViewModel
     ''' </summary>
     Public Overrides Async Function GetItem(ByVal ID As System.Guid, Optional ByVal IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
         Me.ID = ID
-        GetItem = Await Me.GetItem(IncludeDependantsMask)
+        Return Await Me.GetItem(IncludeDependantsMask)
     End Function
 
     Public Overrides Async Function GetItem(Optional ByVal IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)

@@ -201,7 +201,7 @@ Partial Public Class StudyMemberViewModel
         RaisePropertyChanged(NameOf(StudyTransferVisible))
     End Sub
 
-    Public Overrides Sub DefineMenuToolBar()
+    Public Overrides Function DefineMenuToolBar() As List(Of ToolBarItem)
         ' The base items always come first. The extra tools below are appended only in the
         ' authorise mode, so in any other mode the toolbar holds just the base items.
         MyBase.DefineMenuToolBar()
@@ -326,7 +326,8 @@ Partial Public Class StudyMemberViewModel
                              })
         End If
 
-    End Sub
+        Return ToolBarItems
+    End Function
 
     Public Overrides Function ShowToolBarTool(ToolBarItemKey As String) As Boolean?
         ' The base result must have a value, because reading .Value on an empty Boolean?

@@ -30,7 +30,6 @@ Partial Public Class StudyViewModel
 
 #Region "Dependant ViewModels"
 
-	Public Property StudyItemViewModelCollection As StudyItemViewModelCollection
 
 	Public Property CurrentStudyItemViewModel As StudyItemViewModel
 		Get
@@ -75,7 +74,6 @@ Partial Public Class StudyViewModel
 
 #Region "Typed View Models"
 
-	Private Property vmLK As System.Collections.ObjectModel.ObservableCollection(Of ILKStudyViewModel)
 
 	Public ReadOnly Property LKStudyViewModel As LKStudyViewModel
 		Get
@@ -195,7 +193,6 @@ Partial Public Class StudyViewModel
 
 #Region "LK Views"
 
-	Public Property ServiceTypeLK As List(Of LKServiceTypeViewModel)
 
 	Public ReadOnly Property AvailableServiceTypeLK As List(Of LKServiceTypeViewModel)
 		Get
@@ -210,7 +207,6 @@ Partial Public Class StudyViewModel
 		End Get
 	End Property
 
-	Public Property VATCodeLK As List(Of LKVATCodeViewModel)
 
 	Public ReadOnly Property AvailableVATCodeLK As List(Of LKVATCodeViewModel)
 		Get
@@ -222,7 +218,6 @@ Partial Public Class StudyViewModel
 		End Get
 	End Property
 
-	Public Property LedgerCodeLK As List(Of LKLedgerCodeViewModel)
 
 	Public ReadOnly Property AvailableLedgerCodeLK As List(Of LKLedgerCodeViewModel)
 		Get
@@ -234,7 +229,6 @@ Partial Public Class StudyViewModel
 		End Get
 	End Property
 
-	Public Property DiscountCodeLK As List(Of LKDiscountCodeViewModel)
 
 	Public ReadOnly Property AvailableDiscountCodeLK As List(Of LKDiscountCodeViewModel)
 		Get
@@ -246,7 +240,6 @@ Partial Public Class StudyViewModel
 		End Get
 	End Property
 
-	Public Property LeaveReasonLK As List(Of LKLeaveReasonViewModel)
 
 	Public ReadOnly Property AvailableLeaveReasonLK As List(Of LKLeaveReasonViewModel)
 		Get
@@ -511,7 +504,7 @@ Partial Public Class StudyViewModel
 					If ViewMode = TortenixCoreEnums.ViewModeEnum.EditMode Then
 						' Department is a nullable Guid, so emptiness is tested with IsNothing
 						' instead of a string comparison.
-						If ServiceType_Department.IsNothing Then
+						If IsNothing(ServiceType_Department) Then
 							Return False
 						Else
 							Return True
@@ -980,7 +973,7 @@ Partial Public Class StudyViewModel
 					If ViewMode = TortenixCoreEnums.ViewModeEnum.EditMode Then
 						' The template reference is a nullable Guid. In edit mode a missing
 						' template hides the field under the conditional rule.
-						If ServiceType_EmailTemplateApplicationSuccess.IsNothing Then
+						If IsNothing(ServiceType_EmailTemplateApplicationSuccess) Then
 							Return False
 						Else
 							Return True

@@ -140,7 +140,7 @@ Partial Public Class StudyViewModel
 
 #Region "Menu Support"
 
-    Public Overrides Function DefineMenuToolBar() As ObservableCollection(Of ToolBarItem)
+    Public Overrides Function DefineMenuToolBar() As List(Of ToolBarItem)
         ' The base call fills ToolBarItems first and its return value is not used. The entries
         ' below are added after the base items, and the order of the Add calls is the order on the
         ' toolbar.

@@ -48,7 +48,7 @@ Partial Public Class TeacherViewModel
 
   End Sub
 
-  Public Overrides Function DefineMenuToolBar() As ObservableCollection(Of ToolBarItem)
+  Public Overrides Function DefineMenuToolBar() As List(Of ToolBarItem)
 
     ' These keys must match the keys passed to ShowToolBarTool. The lambda is evaluated whenever
     ' visibility is queried, not once at creation.

@@ -5,7 +5,7 @@ Imports Tortenix.DataProxy
 Imports Tortenix.Core
 Imports System.Threading.Tasks
 Imports System.Collections.ObjectModel
-Imports Ensemble = Zendevio.ViewModels.EnsembleViewModel
+Imports Ensemble = Tortenix.ViewModels.EnsembleViewModel
 Imports System.Collections.Generic
 
 ''' <summary>

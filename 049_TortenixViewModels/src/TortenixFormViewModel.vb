@@ -368,7 +368,7 @@ Public Class TortenixFormViewModel
 #End Region
 
 #Region "Menu ToolBar"
-  Public Overrides Function DefineMenuToolBar() As ObservableCollection(Of ToolBarItem)
+  Public Overrides Function DefineMenuToolBar() As List(Of ToolBarItem)
     ' Base tools come first and these are appended after them. Each key must match a case in
     ' ShowToolBarTool and ProcessCommandAsync.
     MyBase.DefineMenuToolBar()

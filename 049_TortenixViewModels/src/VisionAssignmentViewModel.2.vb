@@ -549,7 +549,6 @@ Partial Public Class VisionAssignmentViewModel
         End Get
     End Property
 
-    Public Property VisionAssignmentItemViewModelCollection() As VisionAssignmentItemViewModelCollection
 
     Public Property CurrentVisionAssignmentItemViewModel() As VisionAssignmentItemViewModel
         Get
@@ -585,7 +584,6 @@ Partial Public Class VisionAssignmentViewModel
     End Property
 
 
-    Private Property vmLK As Collections.ObjectModel.ObservableCollection(Of ILKVisionAssignmentViewModel)
 
     Public ReadOnly Property LKVisionAssignmentViewModel() As LKVisionAssignmentViewModel
         Get

@@ -45,7 +45,7 @@ Partial Public Class VisionObservationSectionResponseViewModel
     End Set
   End Property
 
-  <VSEditor(Table:="tblVisionObservationSectionResponse", Prop:="VisionObservationSectionResponse")>
+  <VSEditor("tblVisionObservationSectionResponse", "VisionObservationSectionResponse")>
   Public Property VisionObservationSectionResponse() As System.Guid
     Get
       'BeginGetter Method of Gets the currently selected item from the ComboBox.
@@ -128,7 +128,7 @@ Partial Public Class VisionObservationSectionResponseViewModel
       'EndTooltipMethod of Gets the ToolTip string for the VisionObservationSectionResponse
     End Get
   End Property
-  <VSEditor(Table:="tblVisionObservationSectionResponse", Prop:="VisionAssignmentItem")>
+  <VSEditor("tblVisionObservationSectionResponse", "VisionAssignmentItem")>
   Public Property VisionAssignmentItem() As System.Guid
     Get
       'BeginGetter Method of Gets the currently selected item from the ComboBox.
@@ -196,7 +196,7 @@ Partial Public Class VisionObservationSectionResponseViewModel
       'EndTooltipMethod of Gets the ToolTip string for the VisionAssignmentItem
     End Get
   End Property
-  <VSEditor(Table:="tblVisionObservationSectionResponse", Prop:="VisionObservationSection")>
+  <VSEditor("tblVisionObservationSectionResponse", "VisionObservationSection")>
   Public Property VisionObservationSection() As System.Guid
     Get
       'BeginGetter Method of Gets the currently selected item from the ComboBox.
@@ -264,7 +264,7 @@ Partial Public Class VisionObservationSectionResponseViewModel
       'EndTooltipMethod of Gets the ToolTip string for the VisionObservationSection
     End Get
   End Property
-  <VSEditor(Table:="tblVisionObservationSectionResponse", Prop:="Target", MaxLength:=4000)>
+  <VSEditor("tblVisionObservationSectionResponse", "Target", MaxLength:=4000)>
   Public Property Target() As String
     Get
       'BeginGetter Method of Gets the currently selected item from the ComboBox.
@@ -339,7 +339,7 @@ Partial Public Class VisionObservationSectionResponseViewModel
       'EndTooltipMethod of Gets the ToolTip string for the Target
     End Get
   End Property
-  <VSEditor(Table:="tblVisionObservationSectionResponse", Prop:="CPD", MaxLength:=4000)>
+  <VSEditor("tblVisionObservationSectionResponse", "CPD", MaxLength:=4000)>
   Public Property CPD() As String
     Get
       'BeginGetter Method of Gets the currently selected item from the ComboBox.
@@ -676,7 +676,7 @@ Partial Public Class VisionObservationSectionResponseViewModel
 
 
 #Region " Visionassignmentitem.Visionassignment  Property Definitions "
-  <VSEditor(Table:="tblVisionAssignmentItem", Prop:="VisionAssignment")>
+  <VSEditor("tblVisionAssignmentItem", "VisionAssignment")>
   Public ReadOnly Property VisionAssignmentItem_VisionAssignment() As System.Guid
     Get
       'Cascading Lookups allow the user to be guided through the choices to select a required Options by filtering the subsequent Options based on the parent values selected.
@@ -726,7 +726,7 @@ Partial Public Class VisionObservationSectionResponseViewModel
 #End Region
 
 #Region " Visionassignmentitem.Visionworkflowitem  Property Definitions "
-  <VSEditor(Table:="tblVisionAssignmentItem", Prop:="VisionWorkflowItem")>
+  <VSEditor("tblVisionAssignmentItem", "VisionWorkflowItem")>
   Public ReadOnly Property VisionAssignmentItem_VisionWorkflowItem() As System.Guid
     Get
       'Cascading Lookups allow the user to be guided through the choices to select a required Options by filtering the subsequent Options based on the parent values selected.
@@ -774,7 +774,7 @@ Partial Public Class VisionObservationSectionResponseViewModel
 #End Region
 
 #Region " Visionassignmentitem.Tortenixformxml  Property Definitions "
-  <VSEditor(Table:="tblVisionAssignmentItem", Prop:="TortenixFormXML", MaxLength:=10000)>
+  <VSEditor("tblVisionAssignmentItem", "TortenixFormXML", MaxLength:=10000)>
   Public ReadOnly Property VisionAssignmentItem_TortenixFormXML() As String
     Get
       If isDesignMode Then
@@ -837,7 +837,7 @@ Partial Public Class VisionObservationSectionResponseViewModel
 #End Region
 
 #Region " Visionassignmentitem.Venue  Property Definitions "
-  <VSEditor(Table:="tblVisionAssignmentItem", Prop:="Venue", MaxLength:=100)>
+  <VSEditor("tblVisionAssignmentItem", "Venue", MaxLength:=100)>
   Public ReadOnly Property VisionAssignmentItem_Venue() As String
     Get
       If isDesignMode Then
@@ -887,7 +887,7 @@ Partial Public Class VisionObservationSectionResponseViewModel
 #End Region
 
 #Region " Visionassignmentitem.Complete  Property Definitions "
-  <VSEditor(Table:="tblVisionAssignmentItem", Prop:="Complete")>
+  <VSEditor("tblVisionAssignmentItem", "Complete")>
   Public ReadOnly Property VisionAssignmentItem_Complete() As Boolean
     Get
       If isDesignMode Then
@@ -936,7 +936,7 @@ Partial Public Class VisionObservationSectionResponseViewModel
 #End Region
 
 #Region " Visionassignmentitem.Assignmentdate  Property Definitions "
-  <VSEditor(Table:="tblVisionAssignmentItem", Prop:="AssignmentDate")>
+  <VSEditor("tblVisionAssignmentItem", "AssignmentDate")>
   Public ReadOnly Property VisionAssignmentItem_AssignmentDate() As System.Nullable(Of System.DateTime)
     Get
       If isDesignMode Then
@@ -1079,7 +1079,7 @@ Partial Public Class VisionObservationSectionResponseViewModel
 
 
 #Region " Visionobservationsection.Visionobservationsectiondsc  Property Definitions "
-  <VSEditor(Table:="tblVisionObservationSection", Prop:="VisionObservationSectionDsc", MaxLength:=100)>
+  <VSEditor("tblVisionObservationSection", "VisionObservationSectionDsc", MaxLength:=100)>
   Public ReadOnly Property VisionObservationSection_VisionObservationSectionDsc() As String
     Get
       If isDesignMode Then
@@ -1129,7 +1129,7 @@ Partial Public Class VisionObservationSectionResponseViewModel
 #End Region
 
 #Region " Visionobservationsection.Visionobservationsectionno  Property Definitions "
-  <VSEditor(Table:="tblVisionObservationSection", Prop:="VisionObservationSectionNo")>
+  <VSEditor("tblVisionObservationSection", "VisionObservationSectionNo")>
   Public ReadOnly Property VisionObservationSection_VisionObservationSectionNo() As System.Byte
     Get
       If isDesignMode Then
@@ -1178,7 +1178,7 @@ Partial Public Class VisionObservationSectionResponseViewModel
 #End Region
 
 #Region " Visionobservationsection.Visionobservation  Property Definitions "
-  <VSEditor(Table:="tblVisionObservationSection", Prop:="VisionObservation")>
+  <VSEditor("tblVisionObservationSection", "VisionObservation")>
   Public ReadOnly Property VisionObservationSection_VisionObservation() As System.Guid
     Get
       'Cascading Lookups allow the user to be guided through the choices to select a required Options by filtering the subsequent Options based on the parent values selected.
@@ -1228,7 +1228,7 @@ Partial Public Class VisionObservationSectionResponseViewModel
 #End Region
 
 #Region " Visionobservationsection.Sectionexplanation  Property Definitions "
-  <VSEditor(Table:="tblVisionObservationSection", Prop:="SectionExplanation", MaxLength:=4000)>
+  <VSEditor("tblVisionObservationSection", "SectionExplanation", MaxLength:=4000)>
   Public ReadOnly Property VisionObservationSection_SectionExplanation() As String
     Get
       If isDesignMode Then
@@ -1278,7 +1278,7 @@ Partial Public Class VisionObservationSectionResponseViewModel
 #End Region
 
 #Region " Visionobservationsection.Colourhex  Property Definitions "
-  <VSEditor(Table:="tblVisionObservationSection", Prop:="ColourHex", MaxLength:=7)>
+  <VSEditor("tblVisionObservationSection", "ColourHex", MaxLength:=7)>
   Public ReadOnly Property VisionObservationSection_ColourHex() As String
     Get
       If isDesignMode Then
@@ -1328,7 +1328,7 @@ Partial Public Class VisionObservationSectionResponseViewModel
 #End Region
 
 #Region " Visionobservationsection.Archive  Property Definitions "
-  <VSEditor(Table:="tblVisionObservationSection", Prop:="Archive")>
+  <VSEditor("tblVisionObservationSection", "Archive")>
   Public ReadOnly Property VisionObservationSection_Archive() As Boolean
     Get
       If isDesignMode Then
