@@ -11,7 +11,7 @@ Public Class BusManDirectDebitsListView
     ''' </summary>
     Private Sub dgData_DataContextChanged(sender As Object, e As DependencyPropertyChangedEventArgs) Handles dgData.DataContextChanged
         If Me.DataContext IsNot Nothing Then
-            CType(dgData.DataContext, Tortenix.Xperios.ViewModels.IExcelViewModel).GetFilteredDataAction = _
+            CType(dgData.DataContext, Tortenix.Core.ViewModels.IExcelViewModel).GetFilteredDataAction = _
                 Function() dgData.RecordManager.GetFilteredInDataRecords().Select(Function(x) x.DataItem).ToList
         End If
     End Sub

@@ -15,7 +15,7 @@ Public Class DashboardView
 
     Public Sub SetTaskPanel(Content As Object) Implements IContentContainerView.SetTaskPanel
     End Sub
-    Public Sub Clear()
+    Public Sub Clear() Implements IContentContainerView.Clear
         ' Clearing the view disposes it; repeated calls are allowed because Dispose only sets
         ' disposedValue.
         Me.Dispose()
@@ -45,7 +45,7 @@ Public Class DashboardView
         Dispose(True)
     End Sub
 #End Region
-    Public Sub SetDataContext(ViewModel As Object)
+    Public Sub SetDataContext(ViewModel As Object) Implements IDisplayPanelChild.SetDataContext
 
         ' DataContext belongs to the control's UI thread, so calls from other threads are
         ' re-run there through a blocking Invoke; the repeated call then finds CheckAccess

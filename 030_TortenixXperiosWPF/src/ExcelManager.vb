@@ -206,9 +206,9 @@ Public Class ExcelManager
 
         Dim lReader As Microsoft.Data.Sqlite.SqliteDataReader = Nothing
         Dim lExcelResult = New ServerReplyContext
-        Using lConnection As New DataProxy.DatabaseConnection()
+        Using lConnection As New Tortenix.Xperios.Shared.DataProxy.DatabaseConnection()
             Using TortenixDBCmd As New Microsoft.Data.Sqlite.SqliteCommand(QuerySQL, lConnection.Connection)
-                TortenixDBCmd.CommandType = Data.CommandType.Text
+                TortenixDBCmd.CommandType = System.Data.CommandType.Text
                 ' @ToDate is the current local time to the minute, in yyyy-MM-dd HH:mm form.
                 ' @IncludeScheduledPaymentDebt is always 1.
                 TortenixDBCmd.Parameters.AddWithValue("@ToDate", String.Format("{0:yyyy-MM-dd HH:mm}", Date.Now))
@@ -235,7 +235,7 @@ Public Class ExcelManager
                     ' On failure, rows already written stay in the workbook, and the reply carries
                     ' Success False with the error context.
                     lExcelResult.Success = False
-                    lExcelResult.ErrorContext = DataProxy.ProxyHelper.GetErrorContext(ex, "CreateFromQuery")
+                    lExcelResult.ErrorContext = Tortenix.Xperios.Shared.DataProxy.ProxyHelper.GetErrorContext(ex, "CreateFromQuery")
                 End Try
             End Using
         End Using

@@ -44,8 +44,8 @@ Public Class LKBaseView
             FindName("ExtendedSearchArea").ContentTemplate = extended
         End If
 
-        If DataContext IsNot Nothing AndAlso GetType(ViewModels.ILKBaseViewModelCollection).IsAssignableFrom(DataContext.GetType(  )) Then
-            CType(DataContext, ViewModels.ILKBaseViewModelCollection).IsLoaded = True
+        If DataContext IsNot Nothing AndAlso GetType(Tortenix.Core.ViewModels.ILKBaseViewModelCollection).IsAssignableFrom(DataContext.GetType(  )) Then
+            CType(DataContext, Tortenix.Core.ViewModels.ILKBaseViewModelCollection).IsLoaded = True
         End If
 
     End Sub

@@ -18,7 +18,7 @@ Public Class ReportContainerView
     ''' <summary>
     ''' Replaces any report view the region already held.
     ''' </summary>
-    Public Sub SetContent(RecordCardView As UserControl) Implements IDisplayPanelChild.SetContent
+    Public Sub SetContent(RecordCardView As UserControl)
         ReportRegionControl.Content = RecordCardView
     End Sub
 

@@ -30,7 +30,7 @@ Public Class SpreadsheetViewModel
     End Property
 
     Private m_Workbook As Infragistics.Documents.Excel.Workbook
-    Public Property Workbook As Infragistics.Documents.Excel.Workbook Implements ISpreadsheetViewModel.Workbook
+    Public Property Workbook As Infragistics.Documents.Excel.Workbook
         Get
             Return m_Workbook
         End Get
@@ -128,7 +128,7 @@ Public Class SpreadsheetViewModel
     ''' Loads SpreadsheetFileName only when no workbook is held. Failures are returned in the reply
     ''' context, not thrown.
     ''' </summary>
-    Public Function Open(CreateUISpreadsheet As Boolean) As Core.ServerReplyContext
+    Public Function Open(CreateUISpreadsheet As Boolean) As Core.ServerReplyContext Implements ISpreadsheetViewModel.Open
         Dim objServerReplyContext As Core.ServerReplyContext = New Core.ServerReplyContext
         Try
             If Workbook Is Nothing Then
@@ -147,7 +147,7 @@ Public Class SpreadsheetViewModel
         Return objServerReplyContext
     End Function
 
-    Public Function Create(Of T)(WorksheetName As String, DataSet As List(Of T)) As Core.ServerReplyContext
+    Public Function Create(Of T)(WorksheetName As String, DataSet As List(Of T)) As Core.ServerReplyContext Implements ISpreadsheetViewModel.Create
         ' Replaces any held workbook. An existing control receives it through the Workbook setter,
         ' and a new one through the ucExcel setter.
         Workbook = New Infragistics.Documents.Excel.Workbook

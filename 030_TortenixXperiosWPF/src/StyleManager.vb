@@ -6,7 +6,7 @@ Public Class StyleManager
 
     Private Shared CurrentTheme As String = ""
     'keeps the mergeddictionaries compatible with the classes which expect 'Tortenix.xaml' to be the base resources file
-    Public Sub SetStyle(Optional ThemeName As String = "RoyalDark") Implements IStyleManager.SetStyle
+    Public Sub SetStyle(Optional ThemeName As String = "Dark") Implements IStyleManager.SetStyle
         If Application.Current Is Nothing Then Exit Sub 'exit when there's no application (e.g. design mode)
 
         ' Theme file is Tortenix plus ThemeName, so "RoyalDark" loads TortenixRoyalDark.xaml.

@@ -207,7 +207,7 @@ Public Class TortenixPanel
             ' The panel needs to grow, bring back children that were previously removed.
             For i As Integer = rootStackPanel.Children.Count - 1 To 0 Step -1
                 Dim item As TortenixPanelItem = rootStackPanel.Children.Item(i)
-                If item.Enabled = Tortenix.Xperios.ViewModels.TortenixCoreEnums.PanelItemEnabledEnum.EnableOnRemoval AndAlso Not item.Visibility = Visibility.Visible Then
+                If item.Enabled = TortenixCoreEnums.PanelItemEnabledEnum.EnableOnRemoval AndAlso Not item.Visibility = Visibility.Visible Then
                     item.Visibility = Visibility.Visible
                     UpdatePanelLayout()
                     Exit Sub
@@ -220,7 +220,7 @@ Public Class TortenixPanel
             ' items are tried.
             For i As Integer = rootStackPanel.Children.Count - 1 To 0 Step -1
                 Dim item As TortenixPanelItem = rootStackPanel.Children.Item(i)
-                If (item.Enabled = Tortenix.Xperios.ViewModels.TortenixCoreEnums.PanelItemEnabledEnum.EnableOnRemoval Or item.Enabled = Tortenix.Xperios.ViewModels.TortenixCoreEnums.PanelItemEnabledEnum.EnableOnResize) AndAlso item.Visibility = Visibility.Collapsed Then
+                If (item.Enabled = TortenixCoreEnums.PanelItemEnabledEnum.EnableOnRemoval Or item.Enabled = TortenixCoreEnums.PanelItemEnabledEnum.EnableOnResize) AndAlso item.Visibility = Visibility.Collapsed Then
                     item.Visibility = Visibility.Visible
                     item.Measure(New Size(Double.PositiveInfinity, Double.PositiveInfinity))
                     If currentWidth + item.DesiredSize.Width > Me.ActualWidth Then
@@ -241,7 +241,7 @@ Public Class TortenixPanel
             ' The panel needs to shrink, hide children that can be removed on resize.
             For i As Integer = rootStackPanel.Children.Count - 1 To 1 Step -1
                 Dim item As TortenixPanelItem = rootStackPanel.Children.Item(i)
-                If item.Enabled = Tortenix.Xperios.ViewModels.TortenixCoreEnums.PanelItemEnabledEnum.EnableOnResize AndAlso item.Visibility = Visibility.Visible Then
+                If item.Enabled = TortenixCoreEnums.PanelItemEnabledEnum.EnableOnResize AndAlso item.Visibility = Visibility.Visible Then
                     item.Visibility = Visibility.Collapsed
                     Me.FindSelectedIndex()
                     Exit Sub
@@ -286,7 +286,7 @@ Public Class TortenixPanel
         Dim totalWidth As Integer = 0
         For childIndex As Integer = 0 To rootStackPanel.Children.Count - 1
             Dim child As TortenixPanelItem = rootStackPanel.Children.Item(childIndex)
-            If Not child.Enabled = Tortenix.Xperios.ViewModels.TortenixCoreEnums.PanelItemEnabledEnum.EnabledOnStartup Then
+            If Not child.Enabled = TortenixCoreEnums.PanelItemEnabledEnum.EnabledOnStartup Then
                 If child.Visibility = Visibility.Visible Then
                     totalWidth += child.ActualWidth
                 Else

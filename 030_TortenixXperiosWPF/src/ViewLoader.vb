@@ -176,7 +176,7 @@ Public Class ViewLoader
         Dim WindowView As New PopoutWindow
         RecordCardViewModel.ParentContainerViewModel = New DisplayContainerViewModel
         Dim display As New DisplayContainerViewModel
-        display.SetMainPanel(ContainerView, RecordCardViewModel)
+        display.SetMainPanel(ContainerView, RecordCardViewModel, ItemClass)
         ' RecordCardViewModel is late bound. If it lacks ParentContainerViewModel or CloseAction,
         ' the call fails only at run time.
         RecordCardViewModel.CloseAction = New Action(Sub() WindowView.Close())
@@ -194,7 +194,7 @@ Public Class ViewLoader
     Public Sub DisplaySingleContainerWindow(ContainerView As Object, DataContext As Object) Implements IViewLoader.DisplaySingleContainerWindow
         Dim WindowView As New PopoutWindow
         Dim display As New DisplayContainerViewModel
-        display.SetMainPanel(ContainerView, DataContext)
+        display.SetMainPanel(ContainerView, DataContext, "")
         DataContext.CloseAction = New Action(Sub() WindowView.Close())
         WindowView.Width = 1024
         WindowView.Height = 800
@@ -207,7 +207,7 @@ Public Class ViewLoader
     ''' Shows DisplayContainerViewModel in a new popout window on the UI thread. When
     ''' Application.Current is Nothing, nothing happens.
     ''' </summary>
-    Public Sub PopoutWindow(DisplayContainerViewModel As DisplayContainerViewModel) Implements IViewLoader.PopoutWindow
+    Public Sub PopoutWindow(DisplayContainerViewModel As IContainerViewModel) Implements IViewLoader.PopoutWindow
         If Application.Current IsNot Nothing Then
             If Application.Current.Dispatcher.CheckAccess Then
 
@@ -661,7 +661,7 @@ Public Class ViewLoader
                 elementText = DirectCast(fe, TextBox).Text
             End If
 
-            If Not String.IsNullOrEmpty(elementText) AndAlso elementText.Contains(search, StringComparison.OrdinalIgnoreCase) Then
+            If Not String.IsNullOrEmpty(elementText) AndAlso elementText.IndexOf(search, StringComparison.OrdinalIgnoreCase) >= 0 Then
                 BlinkElement(fe)
 
                 Return fe

@@ -186,7 +186,7 @@ Partial Public Class ucContactCategory
             End If
             ContactCategorySelected = Total
             ' The DataContext must implement IUpdateableViewModel, or this cast fails.
-            CType(DataContext, Tortenix.Xperios.ViewModels.IUpdateableViewModel).Modified = True
+            CType(DataContext, Tortenix.Core.ViewModels.IUpdateableViewModel).Modified = True
         End If
     End Sub
 

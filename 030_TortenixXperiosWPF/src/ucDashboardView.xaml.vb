@@ -17,7 +17,7 @@ Public Class ucDashboardView : Inherits Tortenix.Core.WPF.UserControlBaseView
     ''' <summary>
     ''' Clearing is the same as disposing; repeat calls only set the flag again.
     ''' </summary>
-    Public Sub Clear()
+    Public Sub Clear() Implements IContentContainerView.Clear
         Dispose()
     End Sub
 
@@ -48,7 +48,7 @@ Public Class ucDashboardView : Inherits Tortenix.Core.WPF.UserControlBaseView
     ''' Worker-thread callers are re-run through a blocking Invoke, so DataContext is always set on
     ''' the UI thread. The caller waits until that set completes.
     ''' </summary>
-    Public Sub SetDataContext(ViewModel As Object)
+    Public Sub SetDataContext(ViewModel As Object) Implements IDisplayPanelChild.SetDataContext
         If Not Dispatcher Is Nothing AndAlso Not Dispatcher.CheckAccess() Then
             Dispatcher.Invoke(Sub() SetDataContext(ViewModel))
             Return

@@ -16,9 +16,9 @@ Public Class ucRunQuery
     ' The detect change
     Private Sub ucRunQuery_DataContextChanged(sender As Object, e As DependencyPropertyChangedEventArgs) Handles Me.DataContextChanged
         ' Check Datacontext and cast it to IExcelViewModel
-        If Me.DataContext IsNot Nothing AndAlso GetType(Tortenix.Xperios.ViewModels.IExcelViewModel).IsAssignableFrom(Me.DataContext.GetType) Then
+        If Me.DataContext IsNot Nothing AndAlso GetType(Tortenix.Core.ViewModels.IExcelViewModel).IsAssignableFrom(Me.DataContext.GetType) Then
             ' Define action and pass along to the viewmodel
-            CType(Me.DataContext, Tortenix.Xperios.ViewModels.IExcelViewModel).GetFilteredDataAction = Function()
+            CType(Me.DataContext, Tortenix.Core.ViewModels.IExcelViewModel).GetFilteredDataAction = Function()
                                                                                                           ' Runs each time the view model calls it, so it
                                                                                                           ' reflects the filters set at that moment. Records
                                                                                                           ' hidden by a filter are left out. If the

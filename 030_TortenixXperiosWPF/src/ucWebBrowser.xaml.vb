@@ -133,7 +133,7 @@ Public Class ucWebBrowser
             If InitialNavigationCompleted Then
                 e.Cancel = True
                 Dim target As Uri = Nothing
-                If Uri.TryCreate(e.Uri, UriKind.Absolute, target) AndAlso IsExternalLinkScheme(target) Then
+                If System.Uri.TryCreate(e.Uri, UriKind.Absolute, target) AndAlso IsExternalLinkScheme(target) Then
                     Application.Current.Dispatcher.Invoke(Sub()
                                                               Dim psi As New System.Diagnostics.ProcessStartInfo()
                                                               psi.UseShellExecute = True
@@ -149,9 +149,9 @@ Public Class ucWebBrowser
     End Sub
 
     Private Shared Function IsExternalLinkScheme(target As Uri) As Boolean
-        Return target.Scheme = Uri.UriSchemeHttp OrElse
-               target.Scheme = Uri.UriSchemeHttps OrElse
-               target.Scheme = Uri.UriSchemeMailto
+        Return target.Scheme = System.Uri.UriSchemeHttp OrElse
+               target.Scheme = System.Uri.UriSchemeHttps OrElse
+               target.Scheme = System.Uri.UriSchemeMailto
     End Function
 
 End Class

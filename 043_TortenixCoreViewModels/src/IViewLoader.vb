@@ -5,7 +5,7 @@
 Partial Public Interface IViewLoader
 
   ''' <summary>
-  ''' The seven GetMenuItem lookups each take only a menu key and differ by the kind of view they
+  ''' The six GetMenuItem lookups each take only a menu key and differ by the kind of view they
   ''' return.
   ''' </summary>
   Function GetMenuItemRecordCardView(MenuKey As String) As Object
@@ -13,7 +13,6 @@ Partial Public Interface IViewLoader
   Function GetMenuItemListView(MenuKey As String) As Object
   Function GetMenuItemDialogListView(MenuKey As String) As Object
   Function GetMenuItemReportView(MenuKey As String) As Object
-  Function GetMenuItemTaskView(MenuKey As String) As Object
   Function GetMenuItemLKView(MenuKey As String) As Object
   Function GetView(ViewName As String, Datacontext As Object) As Object
   Function GetCoreView(ViewName As String, Datacontext As Object) As Object
@@ -31,7 +30,6 @@ Partial Public Interface IViewLoader
   ''' String.
   ''' </summary>
   Function GetFilesDialog(Filter As String, StartDirectory As String) As Dictionary(Of String, String)
-  Function SaveFileDialog(Filter As String, StartDirectory As String) As String
   Sub DisplaySingleContainerWindow(ContainerView As Object, DataContext As Object)
   Sub PopoutWindow(ContainerViewModel As IContainerViewModel)
   Sub BringWindowIntoView(AttachedViewModelID As Guid)

@@ -1,5 +1,5 @@
-' Stands in for the data presenter's theme name, filtering state and saved customizations of the commercial WPF
-' control library (Infragistics.Windows.DataPresenter), which can't be had. SaveCustomizations writes the visibility
+' Stands in for the data presenter's theme name, filtering state (the record manager's filtered-in records) and saved
+' customizations of the commercial WPF control library (Infragistics.Windows.DataPresenter), which can't be had. SaveCustomizations writes the visibility
 ' of each field of the field layouts as XML, and LoadCustomizations reads it back onto the fields of the same name.
 Imports System.Xml.Linq
 
@@ -17,7 +17,27 @@ Namespace Infragistics.Windows.DataPresenter
         Public Property IsFilteredOut As Boolean
     End Class
 
+    ''' <summary>The records of a data presenter as filtering leaves them.</summary>
+    Public Class RecordManager
+        Private ReadOnly m_Presenter As DataPresenterBase
+
+        Friend Sub New(presenter As DataPresenterBase)
+            m_Presenter = presenter
+        End Sub
+
+        ''' <summary>The data records that no record filter hides.</summary>
+        Public Function GetFilteredInDataRecords() As IEnumerable(Of DataRecord)
+            Return m_Presenter.Records.OfType(Of DataRecord)().Where(Function(r) Not r.IsFilteredOut)
+        End Function
+    End Class
+
     Partial Public Class DataPresenterBase
+
+        Public ReadOnly Property RecordManager As RecordManager
+            Get
+                Return New RecordManager(Me)
+            End Get
+        End Property
 
         Public Shared ReadOnly ThemeProperty As DependencyProperty = DependencyProperty.Register(
             "Theme", GetType(String), GetType(DataPresenterBase), New FrameworkPropertyMetadata(Nothing))
