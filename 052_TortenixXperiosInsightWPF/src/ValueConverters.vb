@@ -11,7 +11,7 @@ Imports System.Windows.Markup
 #End Region
 
 ''' <summary>
-''' Maps BorderTypeEnum to Visibility. None is collapsed and Single_ is visible. Any other border
+''' Maps BorderTypeEnum to Visibility. None is collapsed and SingleLine is visible. Any other border
 ''' type is visible unless the parameter is "Outer". Values that are not a BorderTypeEnum give
 ''' Nothing.
 ''' </summary>
@@ -26,7 +26,7 @@ Public Class BorderVisibleConverter
 				Case BorderTypeEnum.None
 					Return Visibility.Collapsed
 
-				Case BorderTypeEnum.Single_
+				Case BorderTypeEnum.SingleLine
 					Return Visibility.Visible
 
 				Case Else
@@ -64,13 +64,13 @@ Public Class DesignElementBackgroundColourConverter
 		If values.Count = 2 Then
 			If TypeOf values(0) Is Boolean And TypeOf values(1) Is BooleanFormula Then
 				If CBool(values(0)) Then
-					If CType(values(1), BooleanFormula).Value Then
+					If CType(values(1), BooleanFormula).Value(Nothing, Nothing) Then
 						Return New SolidColorBrush(Color.FromArgb(180, 255, 255, 255))
 					Else
 						Return New SolidColorBrush(Color.FromArgb(48, 0, 0, 128))
 					End If
 				Else
-					If CType(values(1), BooleanFormula).Value Then
+					If CType(values(1), BooleanFormula).Value(Nothing, Nothing) Then
 						Return Brushes.White
 					Else
 						Return New SolidColorBrush(Color.FromArgb(48, 0, 0, 255))

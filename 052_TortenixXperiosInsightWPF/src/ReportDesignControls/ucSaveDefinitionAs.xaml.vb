@@ -320,11 +320,11 @@ Partial Public Class ucSaveDefinitionAs
     Private Sub btnSave_Click(sender As Object, e As Windows.RoutedEventArgs)
         If Me.SaveToClipboard Then
             Dim objSerialiser As New Tortenix.Xperios.ViewModels.ReportSerialiser
-            ' In clipboard mode only report documents are written; statistic and other document
+            ' In clipboard mode only report documents are written; label and other document
             ' types pass through with no action.
             Select Case Me.vmInsightDocument.TortenixDocumentType
-                Case ViewModels.IInsightDocumentViewModel.TortenixDocumentTypeEnum.TORTENIX_STATISTIC_TYPE
-                Case ViewModels.IInsightDocumentViewModel.TortenixDocumentTypeEnum.TORTENIX_REPORT_TYPE
+                Case ViewModels.IInsightDocumentViewModel.TortenixDocumentTypeEnum.Label
+                Case ViewModels.IInsightDocumentViewModel.TortenixDocumentTypeEnum.Report
                     objSerialiser.SaveDesign("", Me.vmInsightDocument.Design)
                 Case Else
             End Select
@@ -357,7 +357,7 @@ Partial Public Class ucSaveDefinitionAs
             Try
                 Dim strNewFileName As String = ""
                 Select Case Me.vmInsightDocument.TortenixDocumentType
-                    Case ViewModels.IInsightDocumentViewModel.TortenixDocumentTypeEnum.TORTENIX_STATISTIC_TYPE
+                    Case ViewModels.IInsightDocumentViewModel.TortenixDocumentTypeEnum.Label
                         ' Mid from Len-4 takes the last five characters. For example, "Sales.lblx"
                         ' has length 10, and Mid from position 6 gives ".lblx". A name of four
                         ' characters or fewer makes the start zero or less, which Mid rejects; the
@@ -374,7 +374,7 @@ Partial Public Class ucSaveDefinitionAs
                             End If
                             strNewFileName = Me.SaveLocation & "\" & strNewFileName
                         End If
-                    Case ViewModels.IInsightDocumentViewModel.TortenixDocumentTypeEnum.TORTENIX_REPORT_TYPE
+                    Case ViewModels.IInsightDocumentViewModel.TortenixDocumentTypeEnum.Report
                         ' Templates are checked before the layout type. CType throws if Design is
                         ' not an InsightReportBase, and the Catch reports it.
                         If CType(vmInsightDocument.Design, Tortenix.Xperios.ViewModels.InsightReportBase).isTemplate Then
@@ -384,7 +384,7 @@ Partial Public Class ucSaveDefinitionAs
                             Else
                                 strNewFileName = strNewFileName & Me.DefinitionName & ".tplx"
                             End If
-                        ElseIf vmInsightDocument.Design.ReportLayoutType = ViewModels.ReportLayoutTypeEnum.Report Then
+                        ElseIf vmInsightDocument.Design.ReportLayoutType = ViewModels.ReportLayoutTypeEnum.Listing Then
                             If Mid(Me.DefinitionName.ToLower, Len(Me.txtDefinitionName.Text) - 4) = ".rptx" Then
                                 strNewFileName = strNewFileName & Me.DefinitionName
                             Else
