@@ -427,7 +427,7 @@ Partial Public Class frmExtractPupil
 
         If rdoRecordperActivity.Checked Then
             ' Starter/leaver is offered per activity unless the record option is hire.
-            If Me.optRecords.Value <> "H" Then Me.gbxStarterLeaver.Visible = True 'Don't display starter leaver if hire
+            If Me.optRecords.Value <> "I" Then Me.gbxStarterLeaver.Visible = True 'Don't display starter leaver if hire
             Me.pnlRecordperActivity.Visible = True
             Me.PDRPerPupilActivity.Visible = True
             updatePupilDateRangeText()

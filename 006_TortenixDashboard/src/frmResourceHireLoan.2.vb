@@ -8,16 +8,6 @@ Partial Public Class frmResourceHireLoan
     Inherits frmInputBase
 
     ''' <summary>
-    ''' Auto-property, so it starts as False until something sets it.
-    ''' </summary>
-    Public Property HasChanges As Boolean
-    ''' <summary>
-    ''' Private auto-property that starts as False, so the form does not treat a record as new
-    ''' unless this is set.
-    ''' </summary>
-    Private Property m_IsResourceHireLoanNew As Boolean
-
-    ''' <summary>
     ''' Switches the screen between the single-resource and multiple-resource layouts.
     ''' </summary>
     Public Property IsMultiResourceHire As Boolean

@@ -1,0 +1,128 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmPrintPupilTimeTable
+    Inherits frmPrintBase
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.lblPupil = New Infragistics.Win.Misc.UltraLabel()
+        Me.txtPupil = New Infragistics.Win.UltraWinEditors.UltraTextEditor()
+        Me.chkSchool = New Infragistics.Win.UltraWinEditors.UltraCheckEditor()
+        Me.cbxSchool = New Infragistics.Win.UltraWinGrid.UltraCombo()
+        Me.lblFromDate = New Infragistics.Win.Misc.UltraLabel()
+        Me.dtpFromDate = New Infragistics.Win.UltraWinEditors.UltraDateTimeEditor()
+        Me.lblToDate = New Infragistics.Win.Misc.UltraLabel()
+        Me.dtpToDate = New Infragistics.Win.UltraWinEditors.UltraDateTimeEditor()
+        Me.frmBase_Fill_Panel.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'frmBase_Fill_Panel
+        '
+        Me.frmBase_Fill_Panel.Controls.Add(Me.dtpToDate)
+        Me.frmBase_Fill_Panel.Controls.Add(Me.lblToDate)
+        Me.frmBase_Fill_Panel.Controls.Add(Me.dtpFromDate)
+        Me.frmBase_Fill_Panel.Controls.Add(Me.lblFromDate)
+        Me.frmBase_Fill_Panel.Controls.Add(Me.cbxSchool)
+        Me.frmBase_Fill_Panel.Controls.Add(Me.chkSchool)
+        Me.frmBase_Fill_Panel.Controls.Add(Me.txtPupil)
+        Me.frmBase_Fill_Panel.Controls.Add(Me.lblPupil)
+        Me.frmBase_Fill_Panel.Size = New System.Drawing.Size(491, 127)
+        '
+        'lblPupil
+        '
+        Me.lblPupil.Location = New System.Drawing.Point(20, 20)
+        Me.lblPupil.Size = New System.Drawing.Size(115, 21)
+        Me.lblPupil.Name = "lblPupil"
+        Me.lblPupil.TabIndex = 0
+        Me.lblPupil.Text = "Pupil"
+        '
+        'txtPupil
+        '
+        Me.txtPupil.Location = New System.Drawing.Point(140, 20)
+        Me.txtPupil.Size = New System.Drawing.Size(260, 21)
+        Me.txtPupil.Name = "txtPupil"
+        Me.txtPupil.TabIndex = 1
+        Me.txtPupil.Text = "All pupils"
+        Me.txtPupil.ReadOnly = True
+        '
+        'chkSchool
+        '
+        Me.chkSchool.Location = New System.Drawing.Point(20, 47)
+        Me.chkSchool.Size = New System.Drawing.Size(115, 21)
+        Me.chkSchool.Name = "chkSchool"
+        Me.chkSchool.TabIndex = 2
+        Me.chkSchool.Text = "School"
+        '
+        'cbxSchool
+        '
+        Me.cbxSchool.Location = New System.Drawing.Point(140, 47)
+        Me.cbxSchool.Size = New System.Drawing.Size(260, 21)
+        Me.cbxSchool.Name = "cbxSchool"
+        Me.cbxSchool.TabIndex = 3
+        Me.cbxSchool.Visible = False
+        '
+        'lblFromDate
+        '
+        Me.lblFromDate.Location = New System.Drawing.Point(20, 74)
+        Me.lblFromDate.Size = New System.Drawing.Size(115, 21)
+        Me.lblFromDate.Name = "lblFromDate"
+        Me.lblFromDate.TabIndex = 4
+        Me.lblFromDate.Text = "From Date"
+        '
+        'dtpFromDate
+        '
+        Me.dtpFromDate.Location = New System.Drawing.Point(140, 74)
+        Me.dtpFromDate.Size = New System.Drawing.Size(120, 21)
+        Me.dtpFromDate.Name = "dtpFromDate"
+        Me.dtpFromDate.TabIndex = 5
+        '
+        'lblToDate
+        '
+        Me.lblToDate.Location = New System.Drawing.Point(20, 101)
+        Me.lblToDate.Size = New System.Drawing.Size(115, 21)
+        Me.lblToDate.Name = "lblToDate"
+        Me.lblToDate.TabIndex = 6
+        Me.lblToDate.Text = "To Date"
+        '
+        'dtpToDate
+        '
+        Me.dtpToDate.Location = New System.Drawing.Point(140, 101)
+        Me.dtpToDate.Size = New System.Drawing.Size(120, 21)
+        Me.dtpToDate.Name = "dtpToDate"
+        Me.dtpToDate.TabIndex = 7
+        '
+        'frmPrintPupilTimeTable
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.ClientSize = New System.Drawing.Size(491, 311)
+        Me.Name = "frmPrintPupilTimeTable"
+        Me.Text = "Print Pupil Timetable"
+        Me.frmBase_Fill_Panel.ResumeLayout(False)
+        Me.frmBase_Fill_Panel.PerformLayout()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Friend WithEvents lblPupil As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents txtPupil As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents chkSchool As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+    Friend WithEvents cbxSchool As Infragistics.Win.UltraWinGrid.UltraCombo
+    Friend WithEvents lblFromDate As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents dtpFromDate As Infragistics.Win.UltraWinEditors.UltraDateTimeEditor
+    Friend WithEvents lblToDate As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents dtpToDate As Infragistics.Win.UltraWinEditors.UltraDateTimeEditor
+End Class
