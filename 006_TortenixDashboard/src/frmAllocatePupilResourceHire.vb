@@ -37,10 +37,9 @@ Public Class frmAllocatePupilResourceHire
         InitialiseFunction()
     End Sub
 
-    Private Sub dgHires_AfterRowActivate(sender As Object, e As EventArgs) Handles dgHires.AfterRowActivate
-        Modified = True
-    End Sub
-
+    ''' <summary>
+    ''' Modified is never set on this form, so closing it without Confirm returns Nothing.
+    ''' </summary>
     Public Overrides Sub Confirm()
         If dgHires.ActiveRow IsNot Nothing Then
             m_HireID = CType(dgHires.ActiveRow.ListObject, dtoResourceHireLoan).HireID

@@ -41,9 +41,11 @@ Public Class frmEnterManualDiary
         If TypeOf cbxActivityPlan.Value Is Guid Then
             ComboLookup.LookupProvision(cbxProvision, CType(cbxActivityPlan.Value, Guid))
         End If
-        Modified = True
     End Sub
 
+    ''' <summary>
+    ''' Modified is never set on this form, so closing it without Confirm enters nothing.
+    ''' </summary>
     Public Overrides Sub Confirm()
 
         If Not TypeOf cbxProvision.Value Is Guid Then

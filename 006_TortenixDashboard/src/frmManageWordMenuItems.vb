@@ -1,6 +1,7 @@
 Imports Infragistics.Win.UltraWinToolbars
 Imports Tortenix.CoreV4
 Imports Tortenix.DataObject
+Imports Tortenix.DataObject.Models
 Imports System.IO
 
 ''' <summary>

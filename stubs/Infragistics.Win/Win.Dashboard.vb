@@ -71,12 +71,29 @@ End Namespace
 Namespace Infragistics.Win.UltraWinTabControl
 
     Partial Public Class UltraTab
-        ''' <summary>The tab's place among the visible tabs of its control, -1 when hidden.</summary>
-        Public ReadOnly Property VisibleIndex As Integer
+        ''' <summary>
+        ''' The tab's place among the visible tabs of its control, -1 when hidden. Setting it moves the
+        ''' tab to that place in the visible order.
+        ''' </summary>
+        Public Property VisibleIndex As Integer
             Get
                 If Control Is Nothing Then Return -1
                 Return Control.VisibleTabs.IndexOf(Me)
             End Get
+            Set(value As Integer)
+                If Control Is Nothing Then Return
+                Dim owner As UltraTabControl = Control
+                Dim visible As List(Of UltraTab) = owner.VisibleTabs
+                If value < 0 OrElse value >= visible.Count OrElse visible(value) Is Me Then Return
+                Dim target As UltraTab = visible(value)
+                Dim wasSelected As Boolean = Selected
+                owner.Tabs.Remove(Me)
+                Dim at As Integer = owner.Tabs.IndexOf(target)
+                ' Moving forward puts the tab after the one now at that place, backward before it.
+                If value > visible.IndexOf(Me) Then at += 1
+                owner.Tabs.Insert(at, Me)
+                If wasSelected Then Selected = True
+            End Set
         End Property
     End Class
 

@@ -194,6 +194,14 @@ Namespace Infragistics.Win.UltraWinTabControl
         End Sub
         Public ReadOnly Property Tab As UltraTab
     End Class
+
+    ''' <summary>The tab that has become active.</summary>
+    Public Class ActiveTabChangedEventArgs
+        Inherits TabEventArgs
+        Public Sub New(tab As UltraTab)
+            MyBase.New(tab)
+        End Sub
+    End Class
 #End Region
 
     ''' <summary>Tabs over pages; the selected tab's page is the one shown.</summary>
@@ -207,7 +215,7 @@ Namespace Infragistics.Win.UltraWinTabControl
 
         Public Event SelectedTabChanged As EventHandler(Of SelectedTabChangedEventArgs)
         Public Event SelectedTabChanging As EventHandler(Of SelectedTabChangingEventArgs)
-        Public Event ActiveTabChanged As EventHandler(Of TabEventArgs)
+        Public Event ActiveTabChanged As EventHandler(Of ActiveTabChangedEventArgs)
         Public Event TabClosing As EventHandler(Of CancelableTabEventArgs)
         Public Event TabClosed As EventHandler(Of TabEventArgs)
 
@@ -266,7 +274,7 @@ Namespace Infragistics.Win.UltraWinTabControl
                 m_SelectedTab = value
                 ShowSelectedPage()
                 RaiseEvent SelectedTabChanged(Me, New SelectedTabChangedEventArgs(previous, value))
-                RaiseEvent ActiveTabChanged(Me, New TabEventArgs(value))
+                RaiseEvent ActiveTabChanged(Me, New ActiveTabChangedEventArgs(value))
             End Set
         End Property
 

@@ -124,12 +124,21 @@ Namespace Infragistics.Win.UltraWinToolbars
 
     ''' <summary>State buttons of which one at a time is checked (unless all may be up).</summary>
     Public Class OptionSet
-        Private ReadOnly m_Manager As UltraToolbarsManager
+        Private m_Manager As UltraToolbarsManager
         Friend Sub New(manager As UltraToolbarsManager, allowAllUp As Boolean, key As String)
-            m_Manager = manager
             Me.AllowAllUp = allowAllUp
             Me.Key = key
             Tools = New OptionSetToolsCollection(Me)
+            Attach(manager)
+        End Sub
+        ''' <summary>A set the designer builds alone; it joins its manager when added to OptionSets.</summary>
+        Public Sub New(key As String)
+            Me.Key = key
+            Tools = New OptionSetToolsCollection(Me)
+        End Sub
+        Friend Sub Attach(manager As UltraToolbarsManager)
+            If m_Manager IsNot Nothing OrElse manager Is Nothing Then Return
+            m_Manager = manager
             AddHandler manager.ToolValueChanged, AddressOf ManagerToolValueChanged
         End Sub
         Public ReadOnly Property Key As String
@@ -177,6 +186,10 @@ Namespace Infragistics.Win.UltraWinToolbars
         Protected Overrides Function GetKeyForItem(item As OptionSet) As String
             Return item.Key
         End Function
+        Protected Overrides Sub InsertItem(index As Integer, item As OptionSet)
+            item.Attach(m_Manager)
+            MyBase.InsertItem(index, item)
+        End Sub
         ''' <summary>Adds a set and gives its index.</summary>
         Public Overloads Function Add(allowAllUp As Boolean, key As String) As Integer
             Add(New OptionSet(m_Manager, allowAllUp, key))

@@ -87,6 +87,10 @@ Namespace Infragistics.Win.UltraWinTree
         Public Function IndexOf(node As UltraTreeNode) As Integer
             Return m_Nodes.IndexOf(node)
         End Function
+        ''' <summary>The place of the node of this key, -1 when there is none.</summary>
+        Public Function IndexOf(key As String) As Integer
+            Return m_Nodes.IndexOfKey(key)
+        End Function
         Public Function GetEnumerator() As IEnumerator(Of UltraTreeNode) Implements IEnumerable(Of UltraTreeNode).GetEnumerator
             Return m_Nodes.Cast(Of UltraTreeNode)().GetEnumerator()
         End Function
