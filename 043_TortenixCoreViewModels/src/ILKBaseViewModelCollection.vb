@@ -45,14 +45,13 @@ Partial Public Interface ILKBaseViewModelCollection
 
   Function InitialLoadLookupItemsAsync() As Task(Of ServerReplyContext)
 
-  Property CollectionDisplayContainerViewModel As CollectionDisplayContainerViewModel
   ''' <summary>
   ''' Takes an ILKBaseViewModel argument. SelectedViewModel is a separate property typed as
-  ''' IUpdateableBaseViewModel.
+  ''' IUpdateableViewModel.
   ''' </summary>
   Property SelectedAction As Action(Of ILKBaseViewModel)
 
-  Property SelectedViewModel As IUpdateableBaseViewModel
+  Property SelectedViewModel As IUpdateableViewModel
   Sub LookupCommandExecute(ByVal Param As String)
   Function LookupCommandCanExecute() As Boolean
 

@@ -1113,8 +1113,12 @@ Public Class ListBaseViewModelCollection(Of T As {Class, IListItemBaseViewModel}
 
         Await SetCurrentListItemAsync(SelectedItem)
     End Function
-    ''' <summary>V5's hook of the same change; runs first in CurrentListViewModelChangedAsync.</summary>
+    ''' <summary>V5's hook of the same change; runs first in CurrentListViewModelChangedAsync, through the form below.</summary>
     Public Overridable Sub CurrentListViewModelChanged()
+    End Sub
+    ''' <summary>Xperios' form of the same hook, given the new item; runs V5's.</summary>
+    Public Overridable Sub CurrentListViewModelChanged(Value As T)
+        CurrentListViewModelChanged()
     End Sub
 
     ''' <summary>
@@ -1186,7 +1190,7 @@ Public Class ListBaseViewModelCollection(Of T As {Class, IListItemBaseViewModel}
     ''' on.
     ''' </summary>
     Public Overridable Async Function CurrentListViewModelChangedAsync(value As T) As Task(Of Boolean)
-        CurrentListViewModelChanged()
+        CurrentListViewModelChanged(value)
         If RefreshToolBarOnSelectionChanged Then
             ToolbarCoordinator.RefreshToolbarInline()
         End If

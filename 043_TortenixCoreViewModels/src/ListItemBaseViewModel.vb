@@ -60,6 +60,19 @@ Public MustInherit Class ListItemBaseViewModel : Inherits UpdateableViewModel : 
         End Get
     End Property
 
+    ' A row's parent card and container are those of the collection it belongs to.
+    Public Overridable ReadOnly Property ParentUpdateableViewModel As IUpdateableViewModel
+        Get
+            Return ParentListCollection?.ParentUpdateableViewModel
+        End Get
+    End Property
+
+    Public Overridable ReadOnly Property ParentContainerViewModel As IContainerViewModel
+        Get
+            Return ParentListCollection?.ParentContainerViewModel
+        End Get
+    End Property
+
     Public Overridable Function SetDefaults() As Boolean Implements IListItemBaseViewModel.SetDefaults
         Return True
     End Function

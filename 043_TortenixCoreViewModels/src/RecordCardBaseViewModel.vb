@@ -392,8 +392,8 @@ Public MustInherit Class RecordCardBaseViewModel(Of T As IRecordCardBaseModel)
     Private Function DropCommandCommandCanExecute(ByVal Param As Object) As Boolean
         Return DropCanExecute(Param)
     End Function
-    Private Sub DropCommandCommandExecute(ByVal Param As Object)
-        DropExecute(Param)
+    Private Async Sub DropCommandCommandExecute(ByVal Param As Object)
+        Await DropExecuteAsync(Param)
     End Sub
 
     ''' <summary>
@@ -407,6 +407,13 @@ Public MustInherit Class RecordCardBaseViewModel(Of T As IRecordCardBaseModel)
     ''' </summary>
     Public Overridable Sub DropExecute(ByVal DropDetail As DropDetail)
     End Sub
+    ''' <summary>
+    ''' Xperios' name of DropExecute: a card overrides one of the two.
+    ''' </summary>
+    Public Overridable Async Function DropExecuteAsync(ByVal DropDetail As DropDetail) As Task
+        DropExecute(DropDetail)
+        Await Task.FromResult(True)
+    End Function
 
 #End Region
 
@@ -630,7 +637,7 @@ Public MustInherit Class RecordCardBaseViewModel(Of T As IRecordCardBaseModel)
         Return Nothing
     End Function
 
-    Public Overridable Function ShowCommunicationTools() As Boolean
+    Public Overridable Overloads Function ShowCommunicationTools() As Boolean
         Return False
     End Function
 
@@ -655,6 +662,10 @@ Public MustInherit Class RecordCardBaseViewModel(Of T As IRecordCardBaseModel)
     ''' </summary>
     Public Overridable Sub SelectCheckBox()
     End Sub
+    Public Overridable Async Function SelectCheckBoxAsync() As Task
+        SelectCheckBox()
+        Await Task.FromResult(True)
+    End Function
 #End Region
 
     ''' <summary>
@@ -679,6 +690,9 @@ Public MustInherit Class RecordCardBaseViewModel(Of T As IRecordCardBaseModel)
     ''' </summary>
     Public Overridable Function SetDefaults() As Boolean
         Return True
+    End Function
+    Public Overridable Function SetDefaultsAsync() As Task(Of Boolean)
+        Return Task.FromResult(SetDefaults())
     End Function
 
     'this method is used to assign any values to the columns and use the collection after a valid ID has been selected
@@ -801,7 +815,7 @@ Public MustInherit Class RecordCardBaseViewModel(Of T As IRecordCardBaseModel)
                     ' call throws and the Catch shows the error.
                     CloseAction.Invoke()    'Please do not use ViewCommands as they are not dynamic
                 Case "EditRecord"
-                    msg = Await BeforeSwitchToEditMode()
+                    msg = Await BeforeSwitchToEditModeAsync()
                     ' The switch to edit mode happens only if BeforeSwitchToEditMode succeeds, so
                     ' overrides can refuse it.
                     If msg.Success Then ViewMode = ViewModeEnum.Edit
@@ -854,6 +868,10 @@ Public MustInherit Class RecordCardBaseViewModel(Of T As IRecordCardBaseModel)
         'Implementation of LoadLookupsCompleted moved to parent and renamed, review use for particular ViewModel
         Return Await Task.FromResult(Of Boolean)(True)
     End Function
+    ' Xperios' name of LoadLookupsCompleted: a card overrides one of the two.
+    Public Overridable Function LoadLookupsCompletedAsync() As Task(Of Boolean)
+        Return LoadLookupsCompleted()
+    End Function
 
     Public Overridable Async Function AfterUpdateUserCode() As Task(Of ServerReplyContext)
 
@@ -866,12 +884,42 @@ Public MustInherit Class RecordCardBaseViewModel(Of T As IRecordCardBaseModel)
         Return msg
     End Function
 
+    ' The Xperios names of the hooks above: a card overrides one of the two names, and the Async
+    ' one calls the V5 one only where a card overrides that.
+    Public Overridable Function AfterUpdateUserCodeAsync() As Task(Of ServerReplyContext)
+        If IsOverridden(GetType(RecordCardBaseViewModel(Of T)), "AfterUpdateUserCode") Then Return AfterUpdateUserCode()
+        Return Task.FromResult(New ServerReplyContext)
+    End Function
+
+    Public Overridable Function BeforeUpdateUserCodeAsync() As Task(Of ServerReplyContext)
+        If IsOverridden(GetType(RecordCardBaseViewModel(Of T)), "BeforeUpdateUserCode") Then Return BeforeUpdateUserCode()
+        Return Task.FromResult(New ServerReplyContext)
+    End Function
+
+    ' Run by a card's SaveDataAsync before and after the whole update, children included.
+    Public Overridable Function BeforeUpdateProcessUserCodeAsync() As Task(Of ServerReplyContext)
+        Return Task.FromResult(New ServerReplyContext)
+    End Function
+
+    Public Overridable Function AfterUpdateProcessUserCodeAsync() As Task(Of ServerReplyContext)
+        Return Task.FromResult(New ServerReplyContext)
+    End Function
+
+    Public Overridable Function AfterGetItemAsync() As Task(Of ServerReplyContext)
+        AfterGetItem()
+        Return Task.FromResult(New ServerReplyContext)
+    End Function
+
     'Allows you to stop switch to Edit Mode from happening.  If you do the call then you must upgrade the CMD parm I think.
     ''' <summary>
     ''' before switching to edit mode you'll probably want to check for Pinlock meaning it's locked to another user
     ''' </summary>
     Public Overridable Async Function BeforeSwitchToEditMode() As Task(Of ServerReplyContext)
         Return Await Task.FromResult(Of ServerReplyContext)(New ServerReplyContext())
+    End Function
+    ' Xperios' name of BeforeSwitchToEditMode: a card overrides one of the two.
+    Public Overridable Function BeforeSwitchToEditModeAsync() As Task(Of ServerReplyContext)
+        Return BeforeSwitchToEditMode()
     End Function
 
     ' A card overrides Delete or DeleteAsync.
@@ -923,7 +971,7 @@ Public MustInherit Class RecordCardBaseViewModel(Of T As IRecordCardBaseModel)
             'Add accounting for any additional Information required any or LinkedList amendments in SetLookupValues
             If SetLookupValues() Then
                 ClearDependencyLists()
-                If SetDefaults() Then
+                If Await SetDefaultsAsync() Then
                     ' Order matters: clearing LKViewModel also sets ID to Guid.Empty, so ID must
                     ' be taken from the new model's RecordUniqueID afterwards, not before.
                     LKViewModel = Nothing

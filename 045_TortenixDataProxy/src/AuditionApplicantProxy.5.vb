@@ -1,11 +1,11 @@
 Partial Public Class AuditionApplicantProxy
     Inherits TortenixBaseProxy
 
-    Public Async Function UpdateAuditionApplicantListAsync(AuditionApplicantModels As List(Of Xperios.Models.AuditionApplicantModel), Optional UseMaster As Boolean = False) As Task(Of Xperios.Core.ServerReplyContext)
+    Public Async Function UpdateAuditionApplicantListAsync(AuditionApplicantModels As List(Of Models.AuditionApplicantModel), Optional UseMaster As Boolean = False) As Task(Of Xperios.Core.ServerReplyContext)
         If AuditionApplicantModels.Count > 0 Then
             ' Unchanged records are dropped here; if none remain, an empty list is still passed
             ' on.
-            Dim ModelsToUpdate As List(Of Xperios.Models.AuditionApplicantModel) = AuditionApplicantModels.Where(Function(m) m.IsAddedOrModified Or m.IsDeleted).ToList
+            Dim ModelsToUpdate As List(Of Models.AuditionApplicantModel) = AuditionApplicantModels.Where(Function(m) m.IsAddedOrModified Or m.IsDeleted).ToList
             Dim Reply = Await UpdateListAsync("AuditionApplicant", ModelsToUpdate, UseMaster).ConfigureAwait(False)
             If Reply.Success Then
                 ' Changes are accepted only after a successful reply, so on failure the models
