@@ -234,7 +234,7 @@ Partial Public Class ApplicationLineViewModel
             If ItemModel Is Nothing Then Return Nothing
             ' For any object state other than Created, the first get may call ReadDisabilityNote,
             ' so simply reading this property can cost a load.
-            If Me.ObjectState <> Core.DataEnums.ObjectStateEnum.Created Then
+            If Me.ObjectState <> Tortenix.Xperios.Core.DataEnums.ObjectStateEnum.Created Then
                 ' This is a lazy load of the note. It is skipped for a Created record, because
                 ' that record has nothing stored to read yet. The _Read flag stops a second load
                 ' once the note is in, and the _Reading flag stops a new load from starting while

@@ -32,7 +32,7 @@ Public MustInherit Class AreaBase
   Private m_AreaType As String
 
   <System.ComponentModel.Browsable(False)> _
-  Public ReadOnly Property VisibleHeight(ByVal EvaluatorAssembly As Object, ByVal DataRow As System.Data.DataRow) As Int16
+  Default Public ReadOnly Property VisibleHeight(ByVal EvaluatorAssembly As Object, ByVal DataRow As System.Data.DataRow) As Int16
     Get
       If Me.Visible(EvaluatorAssembly, DataRow) = True Then
         ' The total is an Int16. For example, sub-areas of 15 and 20 with the second hidden give
@@ -49,7 +49,7 @@ Public MustInherit Class AreaBase
   End Property
 
   <System.ComponentModel.Browsable(False)> _
-  Public ReadOnly Property VisibleHeight(ByVal EvaluatorAssembly As Object) As Int16
+  Default Public ReadOnly Property VisibleHeight(ByVal EvaluatorAssembly As Object) As Int16
     Get
       ' This overload evaluates visibility against the area's own DataRow.
       If Me.Visible(EvaluatorAssembly, Me.DataRow) = True Then

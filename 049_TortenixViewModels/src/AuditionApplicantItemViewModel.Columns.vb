@@ -1,4 +1,5 @@
 Imports Tortenix.Core.ViewModels
+Imports Tortenix.Models
 
 ''' <summary>
 ''' The columns of tblAuditionApplicantItem, the typed ItemModel and ParentCollection, the

@@ -1,5 +1,6 @@
 Imports Tortenix.Core.ViewModels
 Imports Tortenix.DataProxy
+Imports Tortenix.Models
 
 ''' <summary>
 ''' The columns of tblAuditionApplicant that the other pieces read but none declares, the typed

@@ -18,7 +18,7 @@ Public Class BooleanFormula
         End Set
     End Property
 
-    Public ReadOnly Property Value(ByVal EvaluatorInstance As Object, ByVal DataRow As DataRow) As Boolean
+    Default Public ReadOnly Property Value(ByVal EvaluatorInstance As Object, ByVal DataRow As DataRow) As Boolean
         Get
             ' The Object result is converted to Boolean at run time, so a non-Boolean result from
             ' the evaluator can throw here.

@@ -821,11 +821,11 @@ Public Class ConsoleViewModel
                 StringResult = StringResult & "Support : Yes | "
 
                 Select Case ProxyHelper.DataMgrInstance
-                    Case Core.DataEnums.DataMgrInstanceEnum.Local
+                    Case Tortenix.Xperios.Core.DataEnums.DataMgrInstanceEnum.Local
                         StringResult = StringResult & "Data Manager : Local |"
-                    Case Core.DataEnums.DataMgrInstanceEnum.Production
+                    Case Tortenix.Xperios.Core.DataEnums.DataMgrInstanceEnum.Production
                         StringResult = StringResult & "Data Manager : Production |"
-                    Case Core.DataEnums.DataMgrInstanceEnum.Staging
+                    Case Tortenix.Xperios.Core.DataEnums.DataMgrInstanceEnum.Staging
                         StringResult = StringResult & "Data Manager : Staging |"
                 End Select
 
@@ -1678,7 +1678,7 @@ Public Class ConsoleViewModel
                 Task.Run(Async Function()
                              Dim DataProxy As New AzureBlobManagerProxy
                              'Only get blobs from the WelcomeImages sub containers
-                             Dim Reply As ServerObjectListReplyContext(Of String) = Await DataProxy.ListTortenixContainerFolderAsync(Core.DataEnums.AzureStoreAccountEnum.Ensemble, "ensemble", "WelcomeImages")
+                             Dim Reply As ServerObjectListReplyContext(Of String) = Await DataProxy.ListTortenixContainerFolderAsync(Tortenix.Xperios.Core.DataEnums.AzureStoreAccountEnum.Ensemble, "ensemble", "WelcomeImages")
 
                              If Not Reply.Success Then
                                  EnsembleViewModel.LogError(Reply.ErrorContext)
@@ -1707,7 +1707,7 @@ Public Class ConsoleViewModel
                                  'The file hasn't been downloaded so lets download it
                                  Dim NewFileName As String = Path.Combine(di.FullName, WelcomeImage)
 
-                                 Dim UriReply As Core.ServerURIReplyContext = Await DataProxy.GetContainerSecureURIAsync(Core.DataEnums.AzureStoreAccountEnum.Ensemble, "ensemble", "WelcomeImages", WelcomeImage, 60)
+                                 Dim UriReply As Core.ServerURIReplyContext = Await DataProxy.GetContainerSecureURIAsync(Tortenix.Xperios.Core.DataEnums.AzureStoreAccountEnum.Ensemble, "ensemble", "WelcomeImages", WelcomeImage, 60)
 
                                  If Not UriReply.Success Then
                                      EnsembleViewModel.LogError(UriReply.ErrorContext)

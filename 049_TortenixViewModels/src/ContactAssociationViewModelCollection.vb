@@ -242,10 +242,10 @@ Public Class ContactAssociationViewModelCollection
         '+++IsPrimaryContact
         Dim FirstNonDeletedActiveItem = Me.vmList.Where(Function(x) x.ItemModel IsNot Nothing AndAlso x.ItemModel.ObjectState <> DataEnums.ObjectStateEnum.Deleted)
         If FirstNonDeletedActiveItem.Count > 0 Then
-            For Each nondel In Me.vmList.Where(Function(x) x.ItemModel IsNot Nothing AndAlso x.ItemModel.ObjectState <> Tortenix.Core.DataEnums.ObjectStateEnum.Deleted)
+            For Each nondel In Me.vmList.Where(Function(x) x.ItemModel IsNot Nothing AndAlso x.ItemModel.ObjectState <> Tortenix.Xperios.Core.DataEnums.ObjectStateEnum.Deleted)
                 If nondel.IsPrimaryContact Then Exit Sub
             Next
-            Me.vmList.Where(Function(x) x.ItemModel IsNot Nothing AndAlso x.ItemModel.ObjectState <> Tortenix.Core.DataEnums.ObjectStateEnum.Deleted).FirstOrDefault.IsPrimaryContact = True
+            Me.vmList.Where(Function(x) x.ItemModel IsNot Nothing AndAlso x.ItemModel.ObjectState <> Tortenix.Xperios.Core.DataEnums.ObjectStateEnum.Deleted).FirstOrDefault.IsPrimaryContact = True
         End If
 
 

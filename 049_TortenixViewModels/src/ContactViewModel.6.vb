@@ -290,7 +290,7 @@ Partial Public Class ContactViewModel
             Case "Individual"
                 ' The Individual switch is offered only while a newly created record is being
                 ' edited. Once saved, a contact cannot change between person and organisation.
-                If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.EditMode AndAlso Me.ObjectState = Core.DataEnums.ObjectStateEnum.Created Then
+                If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.EditMode AndAlso Me.ObjectState = Tortenix.Xperios.Core.DataEnums.ObjectStateEnum.Created Then
                     Return TortenixCoreEnums.CheckVisibilityEnum.True
                 Else
                     Return TortenixCoreEnums.CheckVisibilityEnum.False

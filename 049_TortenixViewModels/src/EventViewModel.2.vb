@@ -425,7 +425,7 @@ Partial Public Class EventViewModel
                     ' Large text is read on first access only. Records in the Added state have
                     ' nothing stored yet, so no read is made. The Read flag stops repeat reads,
                     ' and the Reading flag stops a second read from starting while one is running.
-                    If Not (ItemModel.ObjectState = Core.DataEnums.ObjectStateEnum.Added Or ItemModel.MinimumRequirements_Read Or ItemModel.MinimumRequirements_Reading) Then
+                    If Not (ItemModel.ObjectState = Tortenix.Xperios.Core.DataEnums.ObjectStateEnum.Added Or ItemModel.MinimumRequirements_Read Or ItemModel.MinimumRequirements_Reading) Then
                         ReadMinimumRequirements()
                     End If
                     Return ItemModel.MinimumRequirements
@@ -510,7 +510,7 @@ Partial Public Class EventViewModel
                 Else
                     ' Same lazy-read rule as MinimumRequirements: no read is made for Added
                     ' records, already read text, or a read in progress.
-                    If Not (ItemModel.ObjectState = Core.DataEnums.ObjectStateEnum.Added Or ItemModel.Instructions_Read Or ItemModel.Instructions_Reading) Then
+                    If Not (ItemModel.ObjectState = Tortenix.Xperios.Core.DataEnums.ObjectStateEnum.Added Or ItemModel.Instructions_Read Or ItemModel.Instructions_Reading) Then
                         ReadInstructions()
                     End If
                     Return ItemModel.Instructions

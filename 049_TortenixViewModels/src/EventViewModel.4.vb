@@ -190,7 +190,7 @@ Partial Public Class EventViewModel
                 ' added record has nothing to read. The Read flag stops a second load, and the
                 ' Reading flag stops the getter from starting another read while one is in
                 ' progress.
-                If ItemModel.ObjectState <> Core.DataEnums.ObjectStateEnum.Added AndAlso ItemModel.EvidenceDsc_Read = False AndAlso ItemModel.EvidenceDsc_Reading = False Then ReadEvidenceDsc()
+                If ItemModel.ObjectState <> Tortenix.Xperios.Core.DataEnums.ObjectStateEnum.Added AndAlso ItemModel.EvidenceDsc_Read = False AndAlso ItemModel.EvidenceDsc_Reading = False Then ReadEvidenceDsc()
                 Return ItemModel.EvidenceDsc
             ElseIf LKEventViewModel IsNot Nothing Then
                 Return LKEventViewModel.GetValue(Of String)("EvidenceDsc")

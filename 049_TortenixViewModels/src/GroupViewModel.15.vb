@@ -90,7 +90,7 @@ Partial Public Class GroupViewModel
     If Me.ImageExists Then
       Dim Rsp As ServerObjectReplyContext(Of Byte())
       Dim PrxAbm As New AzureBlobManagerProxy
-      Rsp = Await PrxAbm.ReadByteArrayAsync(Core.DataEnums.AzureStoreAccountEnum.Ensemble,
+      Rsp = Await PrxAbm.ReadByteArrayAsync(Tortenix.Xperios.Core.DataEnums.AzureStoreAccountEnum.Ensemble,
                                             EnsembleViewModel.CurrentCustomer.CustomerNo,
                                             "Media/Group",
                                             Me.ID.ToString)
@@ -117,15 +117,15 @@ Partial Public Class GroupViewModel
       If Me.MediaData IsNot Nothing Then
         ' The blob is keyed by customer number, the Media/Group folder and the group ID, the
         ' same as the read, and any previous picture is replaced.
-        Rdc = Await PrxAbm.SaveByteArrayAsync(Core.DataEnums.AzureStoreAccountEnum.Ensemble,
+        Rdc = Await PrxAbm.SaveByteArrayAsync(Tortenix.Xperios.Core.DataEnums.AzureStoreAccountEnum.Ensemble,
                                                                EnsembleViewModel.CurrentCustomer.CustomerNo,
                                                                "Media/Group",
                                                                Me.ID.ToString,
                                                                Me.MediaData,
                                                                Me.ContentType,
-                                                               Core.DataEnums.BlobCreateOptionEnum.Overwrite)
+                                                               Tortenix.Xperios.Core.DataEnums.BlobCreateOptionEnum.Overwrite)
       Else
-        Rdc = Await PrxAbm.DeleteBlobAsync(Core.DataEnums.AzureStoreAccountEnum.Ensemble,
+        Rdc = Await PrxAbm.DeleteBlobAsync(Tortenix.Xperios.Core.DataEnums.AzureStoreAccountEnum.Ensemble,
                                                                EnsembleViewModel.CurrentCustomer.CustomerNo,
                                                                "Media/Group",
                                                                Me.ID.ToString)

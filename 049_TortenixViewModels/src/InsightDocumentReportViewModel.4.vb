@@ -45,7 +45,7 @@ Partial Public Class InsightDocumentReportViewModel
     ' Run executes on a thread-pool thread, and ConfigureAwait(False) lets the result return
     ' without the caller's context.
     Return Await Task.Run(Function()
-                            Return Report.Run(Dataview)
+                            Return ProcessDataRecords(Report, Design, Dataview)
                           End Function).ConfigureAwait(False)
 
   End Function

@@ -924,7 +924,7 @@ Public Class IssueEventAttachmentViewModel
                              Dim strCustomerNo As String = CurrentCustomer.CustomerNo.ToString()
                              Dim proxy As New AzureBlobManagerProxy()
                              Dim container As String = "IssueAttachments"
-                             Dim serverReply As ServerURIReplyContext = Await proxy.GetContainerSecureURIAsync(Core.DataEnums.AzureStoreAccountEnum.Customer, strCustomerNo, container, file, 60)
+                             Dim serverReply As ServerURIReplyContext = Await proxy.GetContainerSecureURIAsync(Tortenix.Xperios.Core.DataEnums.AzureStoreAccountEnum.Customer, strCustomerNo, container, file, 60)
                              If serverReply.Success Then
                                  m_AttachmentURL = serverReply.URI.ToString
                                  RaisePropertyChanged(NameOf(AttachmentURL))

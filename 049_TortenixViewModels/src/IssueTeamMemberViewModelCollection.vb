@@ -188,7 +188,7 @@ Public Class IssueTeamMemberViewModelCollection
   Public Overrides Function GetFilteredList() As IEnumerable(Of IssueTeamMemberViewModel)
     ' Deleted items stay in vmList so UpdateListAsync can still send them, but they are hidden
     ' from the filtered view.
-    Return vmList.Where(Function(x) x.ObjectState <> Core.DataEnums.ObjectStateEnum.Deleted).OrderBy(Function(x) x.UserID_LastName)
+    Return vmList.Where(Function(x) x.ObjectState <> Tortenix.Xperios.Core.DataEnums.ObjectStateEnum.Deleted).OrderBy(Function(x) x.UserID_LastName)
   End Function
 
   Public Overloads Async Function UpdateListAsync() As Task(Of ServerReplyContext)

@@ -4,8 +4,7 @@ Imports Tortenix.Core.ViewModels
 Imports Tortenix.DataProxy
 Imports Tortenix.Models
 
-Public Class ProspectusItemViewModelCollection
-    Inherits ListModifyCollectionBaseViewModel(Of ProspectusItemViewModel, ProspectusItemModel)
+Partial Public Class ProspectusItemViewModelCollection
 
 
 #Region "Constructor"
@@ -13,7 +12,7 @@ Public Class ProspectusItemViewModelCollection
 
 
     Public Sub New(ByVal ParentContainerViewModel As IContainerViewModel)
-        MyBase.New(ParentContainerViewModel)
+        Me.ParentContainerViewModel = ParentContainerViewModel
     End Sub
 
 #End Region

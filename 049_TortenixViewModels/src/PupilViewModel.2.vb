@@ -93,7 +93,7 @@ Partial Public Class PupilViewModel
                 ' has nothing to fetch yet. The Reading flag stops a second load from starting
                 ' while one is in progress, for example when the loading code reads this property
                 ' itself.
-                If ItemModel.ObjectState <> Tortenix.Core.DataEnums.ObjectStateEnum.NewObject AndAlso ItemModel.DisabilityNote_Read = False AndAlso ItemModel.DisabilityNote_Reading = False Then
+                If ItemModel.ObjectState <> Tortenix.Xperios.Core.DataEnums.ObjectStateEnum.NewObject AndAlso ItemModel.DisabilityNote_Read = False AndAlso ItemModel.DisabilityNote_Reading = False Then
                     ReadDisabilityNote()
                 End If
                 ' Returns ItemModel.DisabilityNote as the load left it, without a further check.

@@ -87,13 +87,13 @@ Public Class QnADocumentAnswerViewModel
             ' User code can force Hide or Show; only UseDefault falls through to the view-mode
             ' rule.
             Select Case Me.UserCodeCheckVisibility("QnADocumentAnswer")
-                Case ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
+                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
                     Select Case ViewMode
-                        Case ViewModels.TortenixCoreEnums.ViewModeEnum.View
+                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
                             Return True
                         Case Else
                             Return True
@@ -146,13 +146,13 @@ Public Class QnADocumentAnswerViewModel
     Public ReadOnly Property QnADocument_Visible() As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("QnADocument")
-                Case ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
+                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
                     Select Case ViewMode
-                        Case ViewModels.TortenixCoreEnums.ViewModeEnum.View
+                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
                             Return True
                         Case Else
                             Return True
@@ -218,13 +218,13 @@ Public Class QnADocumentAnswerViewModel
     Public ReadOnly Property Answer_Visible() As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("Answer")
-                Case ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
+                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
                     Select Case ViewMode
-                        Case ViewModels.TortenixCoreEnums.ViewModeEnum.View
+                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
                             ' In VB, Nothing = "" is True, so the field is hidden in View mode
                             ' when the text is Nothing or empty; reading Answer here can also
                             ' start the on-demand load.
@@ -280,13 +280,13 @@ Public Class QnADocumentAnswerViewModel
     Public ReadOnly Property QnADocumentAnswerID_Visible() As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("QnADocumentAnswerID")
-                Case ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
+                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
                     Select Case ViewMode
-                        Case ViewModels.TortenixCoreEnums.ViewModeEnum.View
+                        Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View
                             ' Integer compared with Nothing means 0, so an ID of 0 hides the field
                             ' in View mode.
                             If QnADocumentAnswerID = Nothing Then Return False

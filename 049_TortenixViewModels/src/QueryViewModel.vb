@@ -286,7 +286,7 @@ Public Class QueryViewModel
         ' Loads the SQL text on first read only. New records are skipped because nothing is stored
         ' for them yet, and a read already in progress is not started again. The getter returns
         ' the current value at once; the loaded text arrives later through PropertyChanged.
-        If ItemModel.ObjectState <> Core.DataEnums.ObjectStateEnum.Added AndAlso ItemModel.QuerySQL_Read = False AndAlso ItemModel.QuerySQL_Reading = False Then
+        If ItemModel.ObjectState <> Tortenix.Xperios.Core.DataEnums.ObjectStateEnum.Added AndAlso ItemModel.QuerySQL_Read = False AndAlso ItemModel.QuerySQL_Reading = False Then
           ReadQuerySQL()
         End If
         Return ItemModel.QuerySQL

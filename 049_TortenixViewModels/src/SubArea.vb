@@ -56,7 +56,7 @@ Public Class SubArea
   End Property
 
   <Browsable(False)> _
-  Public ReadOnly Property VisibleHeight(ByVal EvaluatorAssembly As Object, ByVal DataRow As System.Data.DataRow) As Int16
+  Default Public ReadOnly Property VisibleHeight(ByVal EvaluatorAssembly As Object, ByVal DataRow As System.Data.DataRow) As Int16
     Get
       ' A hidden sub-area counts as 0. A visible one counts its stored height; HeightCanGrow is
       ' not taken into account.

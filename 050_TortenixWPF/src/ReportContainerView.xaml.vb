@@ -38,13 +38,13 @@ Public Class ReportContainerView
   ''' Unlike SetDataContext, this does no thread marshalling, so callers must already be on the UI
   ''' thread.
   ''' </summary>
-  Public Sub SetContent(RecordCardView As UserControl) Implements IDisplayPanelChild.SetContent
+  Public Sub SetContent(RecordCardView As UserControl)
 
     Me.ReportRegionControl.Content = RecordCardView
 
   End Sub
 
-  Public ReadOnly Property Help_ToolTip As String Implements IDisplayPanelChild.Help_ToolTip
+  Public ReadOnly Property Help_ToolTip As String
     Get
       Return "Show Help for this Window"
     End Get

@@ -145,7 +145,7 @@ Partial Public Class SpreadsheetImportViewModel
     End Property
     Private m_IssuesFound As Integer
     'Updates the button with the progress info
-    Public ReadOnly Property IssuesFound_Formatted As String Implements ISpreadsheetImportViewModel.IssuesFound_Formatted
+    Public ReadOnly Property IssuesFound_Formatted As String
         Get
             ' While a stage is running, the button shows progress instead of the issue count.
             If Processing Then
@@ -189,7 +189,7 @@ Partial Public Class SpreadsheetImportViewModel
     End Property
     Private m_Validating As Boolean
 
-    Public Property ProgressStage As Integer Implements ISpreadsheetImportViewModel.ProgressStage
+    Public Property ProgressStage As Integer
         Get
             Return m_ProgressStage
         End Get
@@ -257,7 +257,7 @@ Partial Public Class SpreadsheetImportViewModel
     End Sub
 
 
-    Public Property ShowJoinTriangle As Boolean
+    Public Property ShowJoinTriangle As Boolean Implements ISpreadsheetImportViewModel.ShowJoinTriangle
         Get
             Return m_ShowJoinTriangle
         End Get

@@ -12,7 +12,7 @@ Partial Public Class ucDashboardView
 	''' <summary>
 	''' Clear only disposes the view; it leaves DataContext as it was.
 	''' </summary>
-	Public Sub Clear()
+	Public Sub Clear() Implements IContentContainerView.Clear
 		Dispose
 	End Sub
 
