@@ -1198,7 +1198,7 @@ Public Class AcademicYearViewModel
 
     End Function
 
-    Public Overrides Sub SetParentExtractViewModel(ParentExtractViewModel As Interfaces.IRecordCardBaseViewModel)
+    Public Overrides Sub SetParentExtractViewModel(ParentExtractViewModel As IRecordCardBaseViewModel)
         Me.ParentExtractViewModel = ParentExtractViewModel
     End Sub
 

@@ -73,7 +73,7 @@ Public Class AcademicYear_SelectAcademicYearFromFinancialYearViewModel
             Dim Label As String = ""
             ' A user-defined label takes precedence; otherwise the language string is used,
             ' falling back to "Academic Year".
-            If Not UserGetLabelDsc(ViewModelPropertyName:="AcademicYear", LabelDsc:=Label) Then Label = XperiosLanguage.GetLanguageString(stringName:="AcademicYear", DefaultText:="Academic Year")
+            If Not UserGetLabelDsc("AcademicYear", Label) Then Label = XperiosLanguage.GetLanguageString(stringName:="AcademicYear", DefaultText:="Academic Year")
             Return Label
         End Get
     End Property
@@ -81,7 +81,7 @@ Public Class AcademicYear_SelectAcademicYearFromFinancialYearViewModel
         Get
             ' A user visibility override decides the result; Default shows the field and any
             ' unknown value hides it.
-            Select Case UserCodeCheckVisibility(ViewModelPropertyName:="AcademicYear")
+            Select Case UserCodeCheckVisibility("AcademicYear")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -97,7 +97,7 @@ Public Class AcademicYear_SelectAcademicYearFromFinancialYearViewModel
     End Property
     Public ReadOnly Property AcademicYear_ToolTip As String
         Get
-            AcademicYear_ToolTip = UserDefinedToolTip(ViewModelPropertyName:="AcademicYear")
+            AcademicYear_ToolTip = UserDefinedToolTip("AcademicYear")
             If AcademicYear_ToolTip = "" Then AcademicYear_ToolTip = ""
         End Get
     End Property

@@ -5,7 +5,7 @@ Imports DevExpress.Mvvm
 Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Utilities
 
-Partial Public Class ActivityPlanCollection
+Partial Public Class ActivityPlanViewModelCollection
     Inherits ListBaseViewModelCollection(Of ActivityPlanViewModel)
     Implements IHelpPopup, IActivityClientViewModel, IExcelViewModel
 
@@ -168,8 +168,6 @@ Partial Public Class ActivityPlanCollection
         Return "Enter the first few characters of the name"
     End Function
 
-    Private HelpTimer As Threading.Timer
-    Private m_HelpPopupEnabled As Boolean
     Public Property HelpPopupEnabled As Boolean Implements IHelpPopup.HelpPopupEnabled
         Get
             Return m_HelpPopupEnabled
@@ -195,8 +193,7 @@ Partial Public Class ActivityPlanCollection
         End Set
     End Property
 
-    Private m_ShowHelpPopup As Boolean
-    Public Property ShowHelpPopup As Boolean Implements IHelpPopup.ShowHelpPopup
+    Public Property ShowHelpPopup As Boolean
         Get
             Return m_ShowHelpPopup
         End Get
@@ -290,7 +287,7 @@ Partial Public Class ActivityPlanCollection
     ''' Only the ServiceType lookup is narrowed, by owner type. Teacher and other unlisted owners
     ''' get calendar service types. Other lookups go to the base class.
     ''' </summary>
-    Public Overrides Function FilterLookup(Of T As Class)(LKName As String, LKList As System.Collections.Generic.List(Of T)) As System.Collections.Generic.List(Of T)
+    Public Overrides Function FilterLookup(Of T As ILKBaseViewModel)(LKName As String, LKList As System.Collections.Generic.List(Of T)) As System.Collections.Generic.List(Of T)
         Select Case LKName
             Case "ServiceType"
                 If ScheduleOwnerType = XperiosEnums.ScheduleOwnerTypeEnum.Undefined Then

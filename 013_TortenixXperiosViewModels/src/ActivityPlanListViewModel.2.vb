@@ -3,7 +3,7 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
-Partial Public Class ActivityPlanListViewModel
+Partial Public Class ActivityPlanViewModelCollection
     Inherits ListBaseViewModelCollection(Of ActivityPlanViewModel)
     Implements IHelpPopup
     Implements IActivityClientViewModel

@@ -4,7 +4,7 @@ Imports Tortenix.Xperios.Models
 Imports System.Text.Json
 Imports System.IO.Compression
 
-Partial Public Class ActivityPlanListViewModel
+Partial Public Class ActivityPlanViewModelCollection
     Inherits ListBaseViewModelCollection(Of ActivityPlanViewModel)
     Implements IHelpPopup
     Implements IActivityClientViewModel

@@ -762,7 +762,7 @@ Partial Public Class ActivityPlanViewModelCollection
     'NB - Cannot have a child relationship to Activity as you will get recurcive updates
     'This is because activity has a Child relationship to the Activity Plan
 
-    Public ReadOnly Property ContactLedgerViewModelCollection As ContactLedgerViewModelCollection Implements IActivityClientViewModel.ContactLedgerViewModelCollection
+    Public ReadOnly Property ContactLedgerViewModelCollection As ContactLedgerViewModelCollection
         Get
             ' RootViewModel?.GetType yields Nothing when there is no root, and
             ' IsAssignableFrom(Nothing) is False. A missing root therefore takes the error branch
@@ -804,7 +804,7 @@ Partial Public Class ActivityPlanViewModelCollection
         End Get
     End Property
 
-    Public ReadOnly Property ActivityPlanViewModelCollection As ActivityPlanViewModelCollection Implements IActivityClientViewModel.ActivityPlanViewModelCollection
+    Public ReadOnly Property ActivityPlanViewModelCollection As ActivityPlanViewModelCollection
         Get
             If GetType(IActivityServiceViewModel).IsAssignableFrom(RootViewModel?.GetType) = True Then
                 ' This returns the root's collection, which need not be this instance. Code that
@@ -817,7 +817,7 @@ Partial Public Class ActivityPlanViewModelCollection
         End Get
     End Property
 
-    Public ReadOnly Property PupilActivityViewModelCollection As PupilActivityViewModelCollection Implements IActivityClientViewModel.PupilActivityViewModelCollection
+    Public ReadOnly Property PupilActivityViewModelCollection As PupilActivityViewModelCollection
         Get
             If GetType(IActivityServiceViewModel).IsAssignableFrom(RootViewModel?.GetType) = True Then
                 ' Pupil activity data comes from the root, not the parent, regardless of
@@ -830,6 +830,66 @@ Partial Public Class ActivityPlanViewModelCollection
         End Get
     End Property
 
+    Public ReadOnly Property IsParentOnScheduleView As Boolean Implements IActivityClientViewModel.IsParentOnScheduleView
+        Get
+            If GetType(IActivityServiceViewModel).IsAssignableFrom(RootViewModel?.GetType) = True Then
+                Return CType(RootViewModel, IActivityServiceViewModel).IsChildOnScheduleView
+            Else
+                DisplayErrorMessage("Ref to IsOnScheduleView", "Invalid reference to expected Parent Updateable View Model to Implement IActivityClientViewModel", True)
+                Return False
+            End If
+        End Get
+    End Property
+
+    Public ReadOnly Property IsParentOnDiaryView As Boolean Implements IActivityClientViewModel.IsParentOnDiaryView
+        Get
+            If GetType(IActivityServiceViewModel).IsAssignableFrom(RootViewModel?.GetType) = True Then
+                Return CType(RootViewModel, IActivityServiceViewModel).IsChildOnDiaryView
+            Else
+                DisplayErrorMessage("Ref to IsOnDiaryView", "Invalid reference to expected Parent Updateable View Model to Implement IActivityClientViewModel", True)
+                Return False
+            End If
+        End Get
+    End Property
+
+    Public ReadOnly Property IsOnScheduleView As Boolean Implements IActivityClientViewModel.IsOnScheduleView
+        Get
+            Return False
+        End Get
+    End Property
+
+    Public ReadOnly Property IsOnDiaryView As Boolean Implements IActivityClientViewModel.IsOnDiaryView
+        Get
+            Return False
+        End Get
+    End Property
+
+#End Region
+
+#Region "IExcelViewModel Fields and Properties"
+    Public Property DataGridUID As String Implements IExcelViewModel.DataGridUID
+        Get
+            Return m_DataGridUID
+        End Get
+        Set(value As String)
+            If Me.ChangePropertyValue(m_DataGridUID, value, "") Then
+                RaisePropertyChanged("DataGridUID")
+            End If
+        End Set
+    End Property
+
+    Public Property CurrentExportRecord As Integer Implements IExcelViewModel.CurrentExportRecord
+        Get
+            Return m_CurrentExportRecord
+        End Get
+        Set(value As Integer)
+            If Me.ChangePropertyValue(m_CurrentExportRecord, value, "") Then
+                RaisePropertyChanged("CurrentExportRecord")
+            End If
+        End Set
+    End Property
+
+    Property GetFilteredDataAction As Func(Of List(Of Object)) Implements IExcelViewModel.GetFilteredDataAction
 #End Region
 
 #Region "Resource Assignments"

@@ -77,7 +77,7 @@ Partial Public Class ActivityPlanYearViewModel
             Dim dsc As String = ""
             ' A label supplied by user code takes precedence. The language string is used only
             ' when UserGetLabelDsc returns False, and the English text is its default.
-            If UserGetLabelDsc(funcName:="Term6StartDate", labelDsc:=dsc) = False Then
+            If UserGetLabelDsc("Term6StartDate", dsc) = False Then
                 dsc = XperiosLanguage.GetLanguageString("Term6StartDate", "Term 6 Start Date") '"Term 6 Start Date"
             End If
             Return dsc
@@ -140,7 +140,7 @@ Partial Public Class ActivityPlanYearViewModel
 
     Public ReadOnly Property Term6StartDate_ToolTip As String
         Get
-            Dim tt As String = Me.UserDefinedToolTip(funcName:="Term6StartDate")
+            Dim tt As String = Me.UserDefinedToolTip("Term6StartDate")
             ' In Visual Basic, comparing with "" is also True when tt is Nothing. Either
             ' result from UserDefinedToolTip falls back to the language string.
             If tt = "" Then
@@ -190,7 +190,7 @@ Partial Public Class ActivityPlanYearViewModel
     Public ReadOnly Property Virtual_Label As String
         Get
             Dim dsc As String = ""
-            If UserGetLabelDsc(funcName:="Virtual", labelDsc:=dsc) = False Then
+            If UserGetLabelDsc("Virtual", dsc) = False Then
                 dsc = XperiosLanguage.GetLanguageString("Virtual", "Virtual") '"Virtual"
             End If
             Return dsc
@@ -221,7 +221,7 @@ Partial Public Class ActivityPlanYearViewModel
     End Property
     Public ReadOnly Property Virtual_ToolTip As String
         Get
-            Dim tt As String = Me.UserDefinedToolTip(funcName:="Virtual")
+            Dim tt As String = Me.UserDefinedToolTip("Virtual")
             If tt = "" Then
                 tt = XperiosLanguage.GetLanguageString("Virtual_ToolTip", "Enter Virtual") 'default value.
             End If
@@ -322,7 +322,7 @@ Partial Public Class ActivityPlanYearViewModel
     Public ReadOnly Property AcademicYear_AcademicYearDsc_Label As String
         Get
             Dim dsc As String = ""
-            If UserGetLabelDsc(funcName:="AcademicYear_AcademicYearDsc", labelDsc:=dsc) = False Then
+            If UserGetLabelDsc("AcademicYear_AcademicYearDsc", dsc) = False Then
                 dsc = XperiosLanguage.GetLanguageString("AcademicYearDsc", "Academic Year") '"Academic Year"
             End If
             Return dsc
@@ -370,7 +370,7 @@ Partial Public Class ActivityPlanYearViewModel
     Public ReadOnly Property AcademicYear_AcademicYearNo_Label As String
         Get
             Dim dsc As String = ""
-            If UserGetLabelDsc(funcName:="AcademicYear_AcademicYearNo", labelDsc:=dsc) = False Then
+            If UserGetLabelDsc("AcademicYear_AcademicYearNo", dsc) = False Then
                 dsc = XperiosLanguage.GetLanguageString("AcademicYearNo", "Academic Year No") '"Academic Year No"
             End If
             Return dsc
@@ -431,7 +431,7 @@ Partial Public Class ActivityPlanYearViewModel
     Public ReadOnly Property AcademicYear_DefaultFirstSession_Label As String
         Get
             Dim dsc As String = ""
-            If UserGetLabelDsc(funcName:="AcademicYear_DefaultFirstSession", labelDsc:=dsc) = False Then
+            If UserGetLabelDsc("AcademicYear_DefaultFirstSession", dsc) = False Then
                 dsc = XperiosLanguage.GetLanguageString("DefaultFirstSession", "Default First Session") '"Default First Session"
             End If
             Return dsc
@@ -478,7 +478,7 @@ Partial Public Class ActivityPlanYearViewModel
     Public ReadOnly Property AcademicYear_DefaultSessions_Label As String
         Get
             Dim dsc As String = ""
-            If UserGetLabelDsc(funcName:="AcademicYear_DefaultSessions", labelDsc:=dsc) = False Then
+            If UserGetLabelDsc("AcademicYear_DefaultSessions", dsc) = False Then
                 dsc = XperiosLanguage.GetLanguageString("DefaultSessions", "Default Sessions") '"Default Sessions"
             End If
             Return dsc
@@ -520,7 +520,7 @@ Partial Public Class ActivityPlanYearViewModel
     Public ReadOnly Property AcademicYear_OpenSchedule_Label As String
         Get
             Dim dsc As String = ""
-            If UserGetLabelDsc(funcName:="AcademicYear_OpenSchedule", labelDsc:=dsc) = False Then
+            If UserGetLabelDsc("AcademicYear_OpenSchedule", dsc) = False Then
                 dsc = XperiosLanguage.GetLanguageString("OpenSchedule", "Open Schedule") '"Open Schedule"
             End If
             Return dsc
@@ -556,7 +556,7 @@ Partial Public Class ActivityPlanYearViewModel
     Public ReadOnly Property AcademicYear_OpenProgression_Label As String
         Get
             Dim dsc As String = ""
-            If UserGetLabelDsc(funcName:="AcademicYear_OpenProgression", labelDsc:=dsc) = False Then
+            If UserGetLabelDsc("AcademicYear_OpenProgression", dsc) = False Then
                 dsc = XperiosLanguage.GetLanguageString("OpenProgression", "Open Progression") '"Open Progression"
             End If
             Return dsc
@@ -606,7 +606,7 @@ Partial Public Class ActivityPlanYearViewModel
     Public ReadOnly Property AcademicYear_OpenOrganisationInvoicing_Label As String
         Get
             Dim dsc As String = ""
-            If UserGetLabelDsc(funcName:="AcademicYear_OpenOrganisationInvoicing", labelDsc:=dsc) = False Then
+            If UserGetLabelDsc("AcademicYear_OpenOrganisationInvoicing", dsc) = False Then
                 dsc = XperiosLanguage.GetLanguageString("OpenOrganisationInvoicing", "Open Organisation Invoicing") '"Open Organisation Invoicing"
             End If
             Return dsc
@@ -662,7 +662,7 @@ Partial Public Class ActivityPlanYearViewModel
     Public ReadOnly Property AcademicYear_OpenIndividualInvoicing_Label As String
         Get
             Dim dsc As String = ""
-            If UserGetLabelDsc(funcName:="AcademicYear_OpenIndividualInvoicing", labelDsc:=dsc) = False Then
+            If UserGetLabelDsc("AcademicYear_OpenIndividualInvoicing", dsc) = False Then
                 dsc = XperiosLanguage.GetLanguageString("OpenIndividualInvoicing", "Open Individual Invoicing") '"Open Individual Invoicing"
             End If
             Return dsc
@@ -715,7 +715,7 @@ Partial Public Class ActivityPlanYearViewModel
     Public ReadOnly Property AcademicYear_OpenOrganisationApplicationInvoicing_Label As String
         Get
             Dim dsc As String = ""
-            If UserGetLabelDsc(funcName:="AcademicYear_OpenOrganisationApplicationInvoicing", labelDsc:=dsc) = False Then
+            If UserGetLabelDsc("AcademicYear_OpenOrganisationApplicationInvoicing", dsc) = False Then
                 dsc = XperiosLanguage.GetLanguageString("OpenOrganisationApplicationInvoicing", "Open Organisation Application Invoicing") '"Open Organisation Application Invoicing"
             End If
             Return dsc
@@ -768,7 +768,7 @@ Partial Public Class ActivityPlanYearViewModel
     Public ReadOnly Property AcademicYear_OpenIndividualApplicationInvoicing_Label As String
         Get
             Dim dsc As String = ""
-            If UserGetLabelDsc(funcName:="AcademicYear_OpenIndividualApplicationInvoicing", labelDsc:=dsc) = False Then
+            If UserGetLabelDsc("AcademicYear_OpenIndividualApplicationInvoicing", dsc) = False Then
                 dsc = XperiosLanguage.GetLanguageString("OpenIndividualApplicationInvoicing", "Open Individual Application Invoicing") '"Open Individual Application Invoicing"
             End If
             Return dsc
@@ -802,7 +802,7 @@ Partial Public Class ActivityPlanYearViewModel
     Public ReadOnly Property AcademicYear_Archive_Label As String
         Get
             Dim dsc As String = ""
-            If UserGetLabelDsc(funcName:="AcademicYear_Archive", labelDsc:=dsc) = False Then
+            If UserGetLabelDsc("AcademicYear_Archive", dsc) = False Then
                 dsc = XperiosLanguage.GetLanguageString("Archive", "Archive") '"Archive"
             End If
             Return dsc
@@ -868,7 +868,7 @@ Partial Public Class ActivityPlanYearViewModel
     Public ReadOnly Property ActivityRate_ActivityRateDsc_Label As String
         Get
             Dim dsc As String = ""
-            If UserGetLabelDsc(funcName:="ActivityRate_ActivityRateDsc", labelDsc:=dsc) = False Then
+            If UserGetLabelDsc("ActivityRate_ActivityRateDsc", dsc) = False Then
                 dsc = XperiosLanguage.GetLanguageString("ActivityRateDsc", "Activity Rate") '"Activity Rate"
             End If
             Return dsc

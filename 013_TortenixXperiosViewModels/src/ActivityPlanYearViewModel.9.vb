@@ -177,7 +177,7 @@ Partial Public Class ActivityPlanYearViewModel
     ''' DirectCast throws. A missing plan or any other category returns Nothing instead of a
     ''' list.
     ''' </summary>
-    Public Overrides Function FilterLookup(Of T)(LKName As String, LKList As List(Of T)) As List(Of T)
+    Public Overrides Function FilterLookup(Of T As ILKBaseViewModel)(LKName As String, LKList As List(Of T)) As List(Of T)
         Select Case LKName
             Case "ActivityRate"
                 If Me.ActivityPlanViewModel IsNot Nothing AndAlso (Me.ActivityPlanViewModel.ServiceType_ServiceTypeCategory = Models.XperiosEnums.ServiceTypeCategoryEnum.StandardRate OrElse Me.ActivityPlanViewModel.ServiceType_ServiceTypeCategory = Models.XperiosEnums.ServiceTypeCategoryEnum.Residential) Then

@@ -3,7 +3,7 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 
-Partial Public Class ActivityPlanYearViewModelCollection
+Partial Public Class ActivityPlanViewModelCollection
     Implements IHelpPopup, IActivityClientViewModel, IExcelViewModel
 
     ''' <summary>

@@ -7,7 +7,7 @@ Imports Tortenix.Xperios.Models
 ''' </summary>
 Public Class ActivityRate_SelectByProspectusItemViewModel
 
-    Inherits Tortenix.Xperios.Core.ListItemBaseViewModel
+    Inherits ListItemBaseViewModel
 
     '''Parent Collection Root Type
     '''Instance Object
@@ -252,7 +252,7 @@ Public Class ActivityRate_SelectByProspectusItemViewModel
 
 
     '''Root Viewmodel
-    Public Overrides ReadOnly Property RootViewModel() As Tortenix.Xperios.Core.IUpdateableViewModel
+    Public Overrides ReadOnly Property RootViewModel() As IUpdateableViewModel
         Get
             ' Nothing when the row has no parent collection, for example in design mode.
             If Me.ParentCollection Is Nothing Then

@@ -8,7 +8,7 @@ Imports Tortenix.Xperios.DataProxy
 ''' </summary>
 Public Class ActivityRate_SelectByProspectusItemViewModelCollection
 
-    Inherits Tortenix.Xperios.Core.ListBaseViewModelCollection(Of Tortenix.Xperios.ViewModels.ActivityRate_SelectByProspectusItemViewModel)
+    Inherits ListBaseViewModelCollection(Of Tortenix.Xperios.ViewModels.ActivityRate_SelectByProspectusItemViewModel)
 
     '''Default constructor. Designed for use in collection composition.
     '''
@@ -19,7 +19,7 @@ Public Class ActivityRate_SelectByProspectusItemViewModelCollection
     End Sub
 
 
-    Public Sub New(RootViewModel As Tortenix.Xperios.Core.IUpdateableViewModel, ParentViewModel As Tortenix.Xperios.Core.IUpdateableViewModel)
+    Public Sub New(RootViewModel As IUpdateableViewModel, ParentViewModel As IUpdateableViewModel)
         MyBase.New()
         MyBase.SetRootViewModel(RootViewModel)
         Me.ParentViewModel = ParentViewModel

@@ -8,7 +8,7 @@ Imports Tortenix.Core.ViewModels
 '   Entity : Activity_SelectActivityByContactModel
 '================================================================================
 Public Class Activity_SelectActivityByContactViewModel
-    Inherits Core.ViewModels.ListItemBaseViewModel
+    Inherits ListItemBaseViewModel
 
     ''' <summary>
     ''' Casts the base ParentListCollection to this row's concrete collection type. CType gives
@@ -83,7 +83,7 @@ Public Class Activity_SelectActivityByContactViewModel
             Dim Dsc As String = ""
             ' Dsc starts as "" and is returned only when UserGetLabelDsc reports True.
             If UserGetLabelDsc("ActivityDsc", Dsc) Then Return Dsc
-            Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ActivityDsc", "Activity")
+            Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("ActivityDsc", "Activity")
         End Get
     End Property
 
@@ -157,7 +157,7 @@ Public Class Activity_SelectActivityByContactViewModel
         Get
             Dim Dsc As String = ""
             If UserGetLabelDsc("ActivityID", Dsc) Then Return Dsc
-            Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ActivityID", "Activity ID")
+            Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("ActivityID", "Activity ID")
         End Get
     End Property
 
@@ -217,7 +217,7 @@ Public Class Activity_SelectActivityByContactViewModel
         Get
             Dim Dsc As String = ""
             If UserGetLabelDsc("ActivityStatus", Dsc) Then Return Dsc
-            Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ActivityStatus", "Activity Status")
+            Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("ActivityStatus", "Activity Status")
         End Get
     End Property
 
@@ -273,7 +273,7 @@ Public Class Activity_SelectActivityByContactViewModel
         Get
             Dim Dsc As String = ""
             If UserGetLabelDsc("ApplicantsRequireApproval", Dsc) Then Return Dsc
-            Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ApplicantsRequireApproval", "Applicants Require Approval")
+            Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("ApplicantsRequireApproval", "Applicants Require Approval")
         End Get
     End Property
 
@@ -355,7 +355,7 @@ Public Class Activity_SelectActivityByContactViewModel
         Get
             Dim Dsc As String = ""
             If UserGetLabelDsc("ApplicationDateTime", Dsc) Then Return Dsc
-            Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ApplicationDateTime", "Application Date Time")
+            Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("ApplicationDateTime", "Application Date Time")
         End Get
     End Property
 
@@ -442,7 +442,7 @@ Public Class Activity_SelectActivityByContactViewModel
         Get
             Dim Dsc As String = ""
             If UserGetLabelDsc("ApplicationRef", Dsc) Then Return Dsc
-            Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ApplicationRef", "Application Ref")
+            Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("ApplicationRef", "Application Ref")
         End Get
     End Property
 
@@ -502,7 +502,7 @@ Public Class Activity_SelectActivityByContactViewModel
         Get
             Dim Dsc As String = ""
             If UserGetLabelDsc("AssociatedHireID", Dsc) Then Return Dsc
-            Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("AssociatedHireID", "Associated Hire ID")
+            Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("AssociatedHireID", "Associated Hire ID")
         End Get
     End Property
 
@@ -582,7 +582,7 @@ Public Class Activity_SelectActivityByContactViewModel
         Get
             Dim Dsc As String = ""
             If UserGetLabelDsc("Booker", Dsc) Then Return Dsc
-            Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("Booker", "Booker")
+            Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("Booker", "Booker")
         End Get
     End Property
 
@@ -661,7 +661,7 @@ Public Class Activity_SelectActivityByContactViewModel
         Get
             Dim Dsc As String = ""
             If UserGetLabelDsc("Debtor", Dsc) Then Return Dsc
-            Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("Debtor", "Debtor")
+            Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("Debtor", "Debtor")
         End Get
     End Property
 
@@ -754,7 +754,7 @@ Public Class Activity_SelectActivityByContactViewModel
         Get
             Dim Dsc As String = ""
             If UserGetLabelDsc("EndDate", Dsc) Then Return Dsc
-            Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("EndDate", "End Date")
+            Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("EndDate", "End Date")
         End Get
     End Property
 
@@ -831,7 +831,7 @@ Public Class Activity_SelectActivityByContactViewModel
         Get
             Dim Dsc As String = ""
             If UserGetLabelDsc("HireAvailable", Dsc) Then Return Dsc
-            Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("HireAvailable", "Hire Available")
+            Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("HireAvailable", "Hire Available")
         End Get
     End Property
 
@@ -910,7 +910,7 @@ Public Class Activity_SelectActivityByContactViewModel
         Get
             Dim Dsc As String = ""
             If UserGetLabelDsc("InvoiceTransID", Dsc) Then Return Dsc
-            Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("InvoiceTransID", "Invoice Trans ID")
+            Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("InvoiceTransID", "Invoice Trans ID")
         End Get
     End Property
 
@@ -989,7 +989,7 @@ Public Class Activity_SelectActivityByContactViewModel
         Get
             Dim Dsc As String = ""
             If UserGetLabelDsc("LeaveReasonInfo", Dsc) Then Return Dsc
-            Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("LeaveReasonInfo", "Leave Reason Info")
+            Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("LeaveReasonInfo", "Leave Reason Info")
         End Get
     End Property
 
@@ -1045,7 +1045,7 @@ Public Class Activity_SelectActivityByContactViewModel
         Get
             Dim Dsc As String = ""
             If UserGetLabelDsc("ParentArchive", Dsc) Then Return Dsc
-            Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ParentArchive", "Parent Archive")
+            Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("ParentArchive", "Parent Archive")
         End Get
     End Property
 
@@ -1104,7 +1104,7 @@ Public Class Activity_SelectActivityByContactViewModel
         Get
             Dim Dsc As String = ""
             If UserGetLabelDsc("ParentStatus", Dsc) Then Return Dsc
-            Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ParentStatus", "Parent Status")
+            Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("ParentStatus", "Parent Status")
         End Get
     End Property
 
@@ -1163,7 +1163,7 @@ Public Class Activity_SelectActivityByContactViewModel
         Get
             Dim Dsc As String = ""
             If UserGetLabelDsc("PupilFirstName", Dsc) Then Return Dsc
-            Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("PupilFirstName", "Pupil First Name")
+            Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("PupilFirstName", "Pupil First Name")
         End Get
     End Property
 
@@ -1222,7 +1222,7 @@ Public Class Activity_SelectActivityByContactViewModel
         Get
             Dim Dsc As String = ""
             If UserGetLabelDsc("PupilID", Dsc) Then Return Dsc
-            Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("PupilID", "Pupil ID")
+            Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("PupilID", "Pupil ID")
         End Get
     End Property
 
@@ -1298,7 +1298,7 @@ Public Class Activity_SelectActivityByContactViewModel
         Get
             Dim Dsc As String = ""
             If UserGetLabelDsc("PupilLastName", Dsc) Then Return Dsc
-            Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("PupilLastName", "Pupil Last Name")
+            Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("PupilLastName", "Pupil Last Name")
         End Get
     End Property
 
@@ -1354,7 +1354,7 @@ Public Class Activity_SelectActivityByContactViewModel
         Get
             Dim Dsc As String = ""
             If UserGetLabelDsc("ServiceType", Dsc) Then Return Dsc
-            Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ServiceType", "Service Type")
+            Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("ServiceType", "Service Type")
         End Get
     End Property
 
@@ -1408,7 +1408,7 @@ Public Class Activity_SelectActivityByContactViewModel
         Get
             Dim Dsc As String = ""
             If UserGetLabelDsc("ServiceTypeCategory", Dsc) Then Return Dsc
-            Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ServiceTypeCategory", "Service Type Category")
+            Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("ServiceTypeCategory", "Service Type Category")
         End Get
     End Property
 
@@ -1482,7 +1482,7 @@ Public Class Activity_SelectActivityByContactViewModel
         Get
             Dim Dsc As String = ""
             If UserGetLabelDsc("StartDate", Dsc) Then Return Dsc
-            Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("StartDate", "Start Date")
+            Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("StartDate", "Start Date")
         End Get
     End Property
 
@@ -1538,7 +1538,7 @@ Public Class Activity_SelectActivityByContactViewModel
     '
     ' Return Reference to the Updateable View Model containing this Item ViewModel
     '================================================================
-    Public ReadOnly Property ParentUpdateableViewModel() As Core.ViewModels.IUpdateableViewModel
+    Public ReadOnly Property ParentUpdateableViewModel() As IUpdateableViewModel
         Get
             ' Returns Nothing when the row has no collection, for example a row built in design
             ' mode.
@@ -1552,7 +1552,7 @@ Public Class Activity_SelectActivityByContactViewModel
     '
     ' Return Reference to the Container View Model containing this Item ViewModel
     '================================================================
-    Public ReadOnly Property ParentContainerViewModel() As Core.ViewModels.IContainerViewModel
+    Public ReadOnly Property ParentContainerViewModel() As IContainerViewModel
         Get
             ' Returns Nothing when the row has no collection, as above.
             If Me.ParentCollection Is Nothing Then Return Nothing

@@ -3,7 +3,7 @@
 ''' exposes a heading for each summary field, and every *_ColLabel property follows the same
 ''' two-step lookup.
 ''' </summary>
-Public Class Activity_SelectSummaryByContactViewModelCollection : Inherits ViewModels.ListBaseViewModelCollection(Of Activity_SelectSummaryByContactViewModel)
+Public Class Activity_SelectSummaryByContactViewModelCollection : Inherits ListBaseViewModelCollection(Of Activity_SelectSummaryByContactViewModel)
 
 #Region " Class Constructs "
 

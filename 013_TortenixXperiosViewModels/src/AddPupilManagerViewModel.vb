@@ -784,7 +784,7 @@ Partial Public Class AddPupilManagerViewModel
     End Sub
 
     'Single filename imports of any file type must be done within a loop context on the spreadsheet file.
-    Private Sub ProcessImport(Filename As String) Implements IDataImportViewModel.ProcessImport
+    Private Sub ProcessImport(Filename As String)
         ' Lower-casing makes the extension check case-insensitive.
         Dim FileExtension As String = IO.Path.GetExtension(Filename).ToLower
         If FileExtension = ".xls" OrElse FileExtension = ".xlsx" Then
@@ -918,7 +918,7 @@ Partial Public Class AddPupilManagerViewModel
     ''' <summary>
     ''' As an Async Sub it cannot be awaited, so ProcessImport returns before rows are added.
     ''' </summary>
-    Private Async Sub ProcessImportExcel(Filename As String) Implements IDataImportViewModel.ProcessImportExcel
+    Private Async Sub ProcessImportExcel(Filename As String)
 
         Dim ImportSchoolBilledPupilsWBViewModel As ISpreadsheetImportViewModel = Nothing
         For Each models As IImportModel In Await CurrentSpreadsheetImportViewModel.ImportSpreadsheetAsync(Filename, "par_ImportExcelTermTime_School_Billed_Pupils", "Tuition_Applicant_And_Pupil")

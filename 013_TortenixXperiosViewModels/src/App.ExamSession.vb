@@ -38,7 +38,7 @@ Partial Public Class ExamSessionViewModel
             Case 4
                 If PupilActivityViewModelCollection.OnPupilActivityListTab = False Then
 
-                    If PupilActivityViewModelCollection Is Nothing Then PupilActivityViewModelCollection = New PupilActivityCollectionViewModel(RootViewModel, Me, True)
+                    If PupilActivityViewModelCollection Is Nothing Then PupilActivityViewModelCollection = New PupilActivityViewModelCollection(RootViewModel, Me, True)
 
                     'Dependent list Lookups
                     Await LoadListLookupsAsync(VMExamSessionListLookupEnum.LeaveReason)

@@ -1,13 +1,13 @@
 Imports Tortenix.Xperios.DataProxy
 
 Public Class ApplicationEvidenceViewModelCollection
-    Inherits Core.ViewModels.ListBaseViewModelCollection(Of ApplicationEvidenceViewModel)
+    Inherits ListBaseViewModelCollection(Of ApplicationEvidenceViewModel)
 
     Public Sub New()
         'Default
     End Sub
 
-    Public Sub New(ParentUpdateableViewModel As Core.ViewModels.IUpdateableViewModel, ParentContainerViewModel As Core.ViewModels.IContainerViewModel, Optional ParentViewModel As Core.ViewModels.IUpdateableViewModel = Nothing, Optional IsDependancyViewModel As Boolean = True)
+    Public Sub New(ParentUpdateableViewModel As IUpdateableViewModel, ParentContainerViewModel As IContainerViewModel, Optional ParentViewModel As IUpdateableViewModel = Nothing, Optional IsDependancyViewModel As Boolean = True)
         Me.ParentUpdateableViewModel = ParentUpdateableViewModel
         ' When no separate parent is given, the updateable parent is used for both.
         If ParentViewModel Is Nothing Then

@@ -23,7 +23,7 @@ Partial Public Class ApplicationLineViewModel
             ' The key is the full property-style name, not the bare column name.
             If UserGetLabelDsc("Contact1ID_PostCode", lc) Then Return lc
             ' The first argument is the language key and the second is the fallback text.
-            Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("PostCode", "Post Code")
+            Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("PostCode", "Post Code")
         End Get
     End Property
 
@@ -69,7 +69,7 @@ Partial Public Class ApplicationLineViewModel
         Get
             Dim lc As String = ""
             If UserGetLabelDsc("Contact1ID_CountryCode", lc) Then Return lc
-            Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("CountryCode", "Country Code")
+            Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("CountryCode", "Country Code")
         End Get
     End Property
 
@@ -123,7 +123,7 @@ Partial Public Class ApplicationLineViewModel
         Get
             Dim lc As String = ""
             If UserGetLabelDsc("Contact1ID_CreatedDate", lc) Then Return lc
-            Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("CreatedDate", "Created Date")
+            Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("CreatedDate", "Created Date")
         End Get
     End Property
 
@@ -174,7 +174,7 @@ Partial Public Class ApplicationLineViewModel
         Get
             Dim lc As String = ""
             If UserGetLabelDsc("Contact1ID_ActiveToDate", lc) Then Return lc
-            Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ActiveToDate", "Active To Date")
+            Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("ActiveToDate", "Active To Date")
         End Get
     End Property
 
@@ -217,7 +217,7 @@ Partial Public Class ApplicationLineViewModel
         Get
             Dim lc As String = ""
             If UserGetLabelDsc("Contact1ID_ContactCategory", lc) Then Return lc
-            Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ContactCategory", "Contact Category")
+            Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("ContactCategory", "Contact Category")
         End Get
     End Property
 
@@ -259,7 +259,7 @@ Partial Public Class ApplicationLineViewModel
         Get
             Dim lc As String = ""
             If UserGetLabelDsc("Contact1ID_Notes", lc) Then Return lc
-            Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("Notes", "Notes")
+            Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("Notes", "Notes")
         End Get
     End Property
 
@@ -301,7 +301,7 @@ Partial Public Class ApplicationLineViewModel
         Get
             Dim lc As String = ""
             If UserGetLabelDsc("Contact1ID_ZendevioContactID", lc) Then Return lc
-            Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ZendevioContactID", "Zendevio Contact ID")
+            Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("ZendevioContactID", "Zendevio Contact ID")
         End Get
     End Property
 
@@ -343,7 +343,7 @@ Partial Public Class ApplicationLineViewModel
         Get
             Dim lc As String = ""
             If UserGetLabelDsc("Contact1ID_BusinessType", lc) Then Return lc
-            Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("BusinessType", "Business Type")
+            Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("BusinessType", "Business Type")
         End Get
     End Property
 
@@ -397,7 +397,7 @@ Partial Public Class ApplicationLineViewModel
         Get
             Dim lc As String = ""
             If UserGetLabelDsc("Contact1ID_Longitude", lc) Then Return lc
-            Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("Longitude", "Longitude")
+            Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("Longitude", "Longitude")
         End Get
     End Property
 
@@ -446,7 +446,7 @@ Partial Public Class ApplicationLineViewModel
         Get
             Dim lc As String = ""
             If UserGetLabelDsc("Contact1ID_Latitude", lc) Then Return lc
-            Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("Latitude", "Latitude")
+            Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("Latitude", "Latitude")
         End Get
     End Property
 
@@ -488,7 +488,7 @@ Partial Public Class ApplicationLineViewModel
         Get
             Dim lc As String = ""
             If UserGetLabelDsc("Contact1ID_BlockAllCommunication", lc) Then Return lc
-            Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("BlockAllCommunication", "Block All Communication")
+            Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("BlockAllCommunication", "Block All Communication")
         End Get
     End Property
 
@@ -525,7 +525,7 @@ Partial Public Class ApplicationLineViewModel
         Get
             Dim lc As String = ""
             If UserGetLabelDsc("Contact1ID_Tags", lc) Then Return lc
-            Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("Tags", "Tags")
+            Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("Tags", "Tags")
         End Get
     End Property
 
@@ -565,7 +565,7 @@ Partial Public Class ApplicationLineViewModel
         Get
             Dim lc As String = ""
             If UserGetLabelDsc("Contact1ID_Archive", lc) Then Return lc
-            Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("Archive", "Archive")
+            Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("Archive", "Archive")
         End Get
     End Property
 
@@ -611,7 +611,7 @@ Partial Public Class ApplicationLineViewModel
         Get
             Dim lc As String = ""
             If UserGetLabelDsc("Contact1ID_ArchivedDate", lc) Then Return lc
-            Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ArchivedDate", "Archived Date")
+            Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("ArchivedDate", "Archived Date")
         End Get
     End Property
 
@@ -660,7 +660,7 @@ Partial Public Class ApplicationLineViewModel
         Get
             Dim lc As String = ""
             If UserGetLabelDsc("Contact1ID_AnonymisedDate", lc) Then Return lc
-            Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("AnonymisedDate", "Anonymised Date")
+            Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("AnonymisedDate", "Anonymised Date")
         End Get
     End Property
 
@@ -699,7 +699,7 @@ Partial Public Class ApplicationLineViewModel
         Get
             Dim lc As String = ""
             If UserGetLabelDsc("Contact1ID_UserArchive", lc) Then Return lc
-            Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("UserArchive", "User Archive")
+            Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("UserArchive", "User Archive")
         End Get
     End Property
 
@@ -735,7 +735,7 @@ Partial Public Class ApplicationLineViewModel
         Get
             Dim lc As String = ""
             If UserGetLabelDsc("Contact1ID_DebtorArchive", lc) Then Return lc
-            Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("DebtorArchive", "Debtor Archive")
+            Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("DebtorArchive", "Debtor Archive")
         End Get
     End Property
 

@@ -35,7 +35,7 @@ Partial Public Class ApplicationLineViewModel
             ' A user-code label takes precedence. Otherwise the language string for "GenderDsc" is
             ' used, with "Gender" as its default text.
             If Not UserGetLabelDsc("Gender_GenderDsc", LabelDsc) Then
-                LabelDsc = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("GenderDsc", "Gender")
+                LabelDsc = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("GenderDsc", "Gender")
             End If
             Return LabelDsc
         End Get
@@ -85,7 +85,7 @@ Partial Public Class ApplicationLineViewModel
         Get
             Dim LabelDsc As String = ""
             If Not UserGetLabelDsc("Gender_SelfIdentify", LabelDsc) Then
-                LabelDsc = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("SelfIdentify", "Self Identify")
+                LabelDsc = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("SelfIdentify", "Self Identify")
             End If
             Return LabelDsc
         End Get
@@ -128,7 +128,7 @@ Partial Public Class ApplicationLineViewModel
         Get
             Dim LabelDsc As String = ""
             If Not UserGetLabelDsc("Gender_Pronoun", LabelDsc) Then
-                LabelDsc = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("Pronoun", "Pronoun")
+                LabelDsc = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("Pronoun", "Pronoun")
             End If
             Return LabelDsc
         End Get
@@ -173,7 +173,7 @@ Partial Public Class ApplicationLineViewModel
         Get
             Dim LabelDsc As String = ""
             If Not UserGetLabelDsc("Gender_Archive", LabelDsc) Then
-                LabelDsc = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("Archive", "Archive")
+                LabelDsc = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("Archive", "Archive")
             End If
             Return LabelDsc
         End Get
@@ -304,7 +304,7 @@ Partial Public Class ApplicationLineViewModel
             If Not UserGetLabelDsc("AdditionalInformationForm_TortenixFormDsc", LabelDsc) Then
                 ' The label key is shared with HireInformationForm_TortenixFormDsc, so renaming
                 ' the language string changes both labels.
-                LabelDsc = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("TortenixFormDsc", "Tortenix Form")
+                LabelDsc = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("TortenixFormDsc", "Tortenix Form")
             End If
             Return LabelDsc
         End Get
@@ -381,7 +381,7 @@ Partial Public Class ApplicationLineViewModel
         Get
             Dim LabelDsc As String = ""
             If Not UserGetLabelDsc("AdditionalInformationForm_TortenixFormType", LabelDsc) Then
-                LabelDsc = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("TortenixFormType", "Tortenix Form Type")
+                LabelDsc = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("TortenixFormType", "Tortenix Form Type")
             End If
             Return LabelDsc
         End Get
@@ -540,7 +540,7 @@ Partial Public Class ApplicationLineViewModel
         Get
             Dim LabelDsc As String = ""
             If Not UserGetLabelDsc("AdditionalInformationForm_Archive", LabelDsc) Then
-                LabelDsc = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("Archive", "Archive")
+                LabelDsc = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("Archive", "Archive")
             End If
             Return LabelDsc
         End Get
@@ -661,7 +661,7 @@ Partial Public Class ApplicationLineViewModel
             If Not UserGetLabelDsc("HireInformationForm_TortenixFormDsc", LabelDsc) Then
                 ' Uses the same language key and default text as the additional-information
                 ' description label.
-                LabelDsc = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("TortenixFormDsc", "Tortenix Form")
+                LabelDsc = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("TortenixFormDsc", "Tortenix Form")
             End If
             Return LabelDsc
         End Get
@@ -739,7 +739,7 @@ Partial Public Class ApplicationLineViewModel
             If Not UserGetLabelDsc("HireInformationForm_TortenixFormType", LabelDsc) Then
                 ' Shares the "TortenixFormType" language key with the additional-information type
                 ' label.
-                LabelDsc = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("TortenixFormType", "Tortenix Form Type")
+                LabelDsc = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("TortenixFormType", "Tortenix Form Type")
             End If
             Return LabelDsc
         End Get

@@ -1,6 +1,6 @@
 Imports Tortenix.Core
 Imports Tortenix.Core.ViewModels
-Imports Tortenix.Xperios.Shared.ViewModels.XperiosLanguage
+Imports Tortenix.Xperios.ViewModels.XperiosLanguage
 
 Partial Public Class ApplicationLineViewModel
 

@@ -313,7 +313,7 @@ Public Class ApplicationViewModelCollection
     Using Proxy As New ApplicationProxy(UseMaster)
       ' Whether archived applications are included comes from the shared
       ' XperiosViewModel.IncludeArchive setting, not from a parameter.
-      Dim Reply As ServerModelListReplyContext(Of ApplicationModel) = Await Proxy.GetApplicationListAsync(Xperios.Shared.ViewModels.XperiosViewModel.IncludeArchive, Offset, Take)
+      Dim Reply As ServerModelListReplyContext(Of ApplicationModel) = Await Proxy.GetApplicationListAsync(Xperios.ViewModels.XperiosViewModel.IncludeArchive, Offset, Take)
       ' Paging works by clearing only on the first page. Offset 0, Take 50 replaces the list.
       ' Offset 50, Take 50 then appends the next 50 to it.
       Await LoadListAsync(Reply, (Offset = 0))

@@ -82,7 +82,7 @@ Public Partial Class AuditionApplicantViewModel
             ' A label from UserGetLabelDsc wins. Otherwise the language table is asked, with the
             ' English text as the fallback.
             If Not UserGetLabelDsc("AdditionalInformationForm", Val) Then
-                Return Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("AdditionalInformationForm", "Additional Information Form")
+                Return Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("AdditionalInformationForm", "Additional Information Form")
             Else
                 Return Val
             End If
@@ -220,7 +220,7 @@ Public Partial Class AuditionApplicantViewModel
             Dim Val As String = ""
 
             If Not UserGetLabelDsc("AdditionalInformationXML", Val) Then
-                Return Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("AdditionalInformationXML", "Additional Information XML")
+                Return Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("AdditionalInformationXML", "Additional Information XML")
             Else
                 Return Val
             End If
@@ -320,7 +320,7 @@ Public Partial Class AuditionApplicantViewModel
             Dim Val As String = ""
 
             If Not UserGetLabelDsc("ApplicationDateTime", Val) Then
-                Return Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ApplicationDateTime", "Application Date Time")
+                Return Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("ApplicationDateTime", "Application Date Time")
             Else
                 Return Val
             End If
@@ -402,7 +402,7 @@ Public Partial Class AuditionApplicantViewModel
             Dim Val As String = ""
 
             If Not UserGetLabelDsc("ApplicationRef", Val) Then
-                Return Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ApplicationRef", "Application Ref")
+                Return Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("ApplicationRef", "Application Ref")
             Else
                 Return Val
             End If
@@ -490,7 +490,7 @@ Public Partial Class AuditionApplicantViewModel
             Dim Val As String = ""
 
             If Not UserGetLabelDsc("Audition", Val) Then
-                Return Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("Audition", "Audition")
+                Return Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("Audition", "Audition")
             Else
                 Return Val
             End If
@@ -576,7 +576,7 @@ Public Partial Class AuditionApplicantViewModel
             Dim Val As String = ""
 
             If Not UserGetLabelDsc("AuditionApplicant", Val) Then
-                Return Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("AuditionApplicant", "Audition Applicant")
+                Return Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("AuditionApplicant", "Audition Applicant")
             Else
                 Return Val
             End If
@@ -678,7 +678,7 @@ Public Partial Class AuditionApplicantViewModel
             Dim Val As String = ""
 
             If Not UserGetLabelDsc("AuditionResultXML", Val) Then
-                Return Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("AuditionResultXML", "Audition Result XML")
+                Return Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("AuditionResultXML", "Audition Result XML")
             Else
                 Return Val
             End If
@@ -773,7 +773,7 @@ Public Partial Class AuditionApplicantViewModel
             Dim Val As String = ""
 
             If Not UserGetLabelDsc("AuditionTimeSlot", Val) Then
-                Return Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("AuditionTimeSlot", "Audition Time Slot")
+                Return Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("AuditionTimeSlot", "Audition Time Slot")
             Else
                 Return Val
             End If

@@ -4,7 +4,7 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Core.DataEnums
 
 Partial Public Class AuditionApplicantViewModelCollection
-	Inherits BasePupilActivityViewModelCollection
+	Inherits PupilActivityViewModelCollection
 
 
 

@@ -1064,7 +1064,7 @@ Partial Public Class BookingPupilViewModel
 
 #End Region
 
-  Public Overrides ReadOnly Property RootViewModel As ViewModels.IUpdateableViewModel
+  Public Overrides ReadOnly Property RootViewModel As IUpdateableViewModel
     Get
       ' Without a parent collection there is no root view model, and this returns Nothing.
       Return ParentCollection?.RootViewModel

@@ -14,7 +14,7 @@ Public Class BookingViewModelCollection
     ''' without the third argument therefore takes every lookup list from ParentViewModel. Pass
     ''' False for a standalone list that loads its own lookups.
     ''' </summary>
-    Public Sub New(ByVal RootViewModel As Core.IUpdateableViewModel, ByVal ParentViewModel As Core.IUpdateableViewModel, Optional ByVal IsDependancyViewModel As Boolean = True)
+    Public Sub New(ByVal RootViewModel As IUpdateableViewModel, ByVal ParentViewModel As IUpdateableViewModel, Optional ByVal IsDependancyViewModel As Boolean = True)
         Me.SetRootViewModel(RootViewModel)
         Me.ParentViewModel = ParentViewModel
         Me.IsDependancyViewModel = IsDependancyViewModel

@@ -22,7 +22,7 @@ Public Class BusManConnectionRequestsViewModel
 MyBase.InitialiseViewModel()
     End Sub
 
-    Public Overrides Function DefineMenuToolBar() As List(Of Core.ToolBarItem)
+    Public Overrides Function DefineMenuToolBar() As List(Of ToolBarItem)
 MyBase.DefineMenuToolBar()
 ' Communication tools are appended after the base items, and the returned ToolBarItems
 ' holds both.

@@ -641,7 +641,7 @@ Public Class CampaignStageViewModel
     ''' ParentCollection may be Nothing for a standalone or lookup item. Attach = True needs a
     ''' collection, because the item adds itself to that collection's VmList.
     ''' </summary>
-    Public Sub New(ByVal ParentCollection As CampaignStageViewModelCollection, ByVal Attach As Boolean, ByVal ItemModel As IBaseModel, Optional LKViewModel As Xperios.ViewModels.ILKBaseViewModel = Nothing, Optional ByVal ComplexViewModel As Boolean = False)
+    Public Sub New(ByVal ParentCollection As CampaignStageViewModelCollection, ByVal Attach As Boolean, ByVal ItemModel As IBaseModel, Optional LKViewModel As ILKBaseViewModel = Nothing, Optional ByVal ComplexViewModel As Boolean = False)
         Me.ParentListCollection = ParentCollection
         Me.ParentViewModel = If(ParentCollection Is Nothing, Nothing, ParentCollection.ParentViewModel)
         Me.ItemModelBase = ItemModel

@@ -415,7 +415,7 @@ Partial Public Class CentreViewModel
     End Sub
 
 
-    Public Overrides Function FilterLookup(Of T)(ByVal LKName As String, ByVal LKList As List(Of T)) As List(Of T)
+    Public Overrides Function FilterLookup(Of T As ILKBaseViewModel)(ByVal LKName As String, ByVal LKList As List(Of T)) As List(Of T)
 
         Select Case LKName
             Case "Prospectus"

@@ -5,7 +5,7 @@ Imports System.Net.Http
 
 Partial Public Class CommunicationsViewModel
     Inherits DialogViewModel
-    Implements ViewModels.ICommunicationsViewModel
+    Implements ICommunicationsViewModel
 
     ''' <summary>
     ''' Explicit values stay fixed even if the members are reordered.

@@ -64,7 +64,7 @@ Public Class Configuration_CheckSecurityProtocolsViewModel
             Dim LabelDsc As String = ""
             ' A user-defined label takes precedence over the localised text.
             Dim IsCustom As Boolean = UserGetLabelDsc(NameOf(Result), LabelDsc)
-            If (IsCustom = False) Then LabelDsc = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("Result", "Result")
+            If (IsCustom = False) Then LabelDsc = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("Result", "Result")
             Return LabelDsc
         End Get
     End Property
@@ -145,7 +145,7 @@ Public Class Configuration_CheckSecurityProtocolsViewModel
         Get
             Dim LabelDsc As String = ""
             Dim IsCustom As Boolean = UserGetLabelDsc(NameOf(Status), LabelDsc)
-            If (IsCustom = False) Then LabelDsc = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("Status", "Status")
+            If (IsCustom = False) Then LabelDsc = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("Status", "Status")
             Return LabelDsc
         End Get
     End Property
@@ -173,7 +173,7 @@ Public Class Configuration_CheckSecurityProtocolsViewModel
             Dim _ToolTip As String = Me.UserDefinedToolTip(NameOf(Status))
             ' Without a user tooltip, the localised "Status_ToolTip" text is used; its default is
             ' empty.
-            If (_ToolTip = "") Then _ToolTip = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("Status_ToolTip", "")
+            If (_ToolTip = "") Then _ToolTip = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("Status_ToolTip", "")
             Return _ToolTip
         End Get
     End Property

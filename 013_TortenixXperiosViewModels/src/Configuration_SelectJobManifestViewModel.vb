@@ -72,7 +72,7 @@ Public Class Configuration_SelectJobManifestViewModel
             ' A user-defined label takes precedence. Otherwise the language lookup applies, with
             ' the English text as its fallback.
             If Not UserGetLabelDsc(NameOf(ActiveReportPeriods), label) Then
-                label = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString(NameOf(ActiveReportPeriods), "Active Report Periods")
+                label = Xperios.ViewModels.XperiosLanguage.GetLanguageString(NameOf(ActiveReportPeriods), "Active Report Periods")
             End If
             Return label
         End Get
@@ -172,7 +172,7 @@ Public Class Configuration_SelectJobManifestViewModel
         Get
             Dim label As String = ""
             If Not UserGetLabelDsc(NameOf(BookingReminderCount), label) Then
-                label = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString(NameOf(BookingReminderCount), "Booking Reminder Count")
+                label = Xperios.ViewModels.XperiosLanguage.GetLanguageString(NameOf(BookingReminderCount), "Booking Reminder Count")
             End If
             Return label
         End Get
@@ -258,7 +258,7 @@ Public Class Configuration_SelectJobManifestViewModel
         Get
             Dim label As String = ""
             If Not UserGetLabelDsc(NameOf(GroupProgressionCount), label) Then
-                label = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString(NameOf(GroupProgressionCount), "Group Progression Count")
+                label = Xperios.ViewModels.XperiosLanguage.GetLanguageString(NameOf(GroupProgressionCount), "Group Progression Count")
             End If
             Return label
         End Get
@@ -343,7 +343,7 @@ Public Class Configuration_SelectJobManifestViewModel
         Get
             Dim label As String = ""
             If Not UserGetLabelDsc(NameOf(HireProgressCount), label) Then
-                label = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString(NameOf(HireProgressCount), "Hire Progress Count")
+                label = Xperios.ViewModels.XperiosLanguage.GetLanguageString(NameOf(HireProgressCount), "Hire Progress Count")
             End If
             Return label
         End Get
@@ -428,7 +428,7 @@ Public Class Configuration_SelectJobManifestViewModel
         Get
             Dim label As String = ""
             If Not UserGetLabelDsc(NameOf(OpenConsultations), label) Then
-                label = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString(NameOf(OpenConsultations), "Open Consultations")
+                label = Xperios.ViewModels.XperiosLanguage.GetLanguageString(NameOf(OpenConsultations), "Open Consultations")
             End If
             Return label
         End Get
@@ -513,7 +513,7 @@ Public Class Configuration_SelectJobManifestViewModel
         Get
             Dim label As String = ""
             If Not UserGetLabelDsc(NameOf(TuitionProgressionCount), label) Then
-                label = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString(NameOf(TuitionProgressionCount), "Tuition Progression Count")
+                label = Xperios.ViewModels.XperiosLanguage.GetLanguageString(NameOf(TuitionProgressionCount), "Tuition Progression Count")
             End If
             Return label
         End Get
@@ -598,7 +598,7 @@ Public Class Configuration_SelectJobManifestViewModel
         Get
             Dim label As String = ""
             If Not UserGetLabelDsc(NameOf(UnconfirmedLessonCount), label) Then
-                label = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString(NameOf(UnconfirmedLessonCount), "Unconfirmed Lesson Count")
+                label = Xperios.ViewModels.XperiosLanguage.GetLanguageString(NameOf(UnconfirmedLessonCount), "Unconfirmed Lesson Count")
             End If
             Return label
         End Get
@@ -683,7 +683,7 @@ Public Class Configuration_SelectJobManifestViewModel
         Get
             Dim label As String = ""
             If Not UserGetLabelDsc(NameOf(UnpaidInvoices), label) Then
-                label = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString(NameOf(UnpaidInvoices), "Unpaid Invoices")
+                label = Xperios.ViewModels.XperiosLanguage.GetLanguageString(NameOf(UnpaidInvoices), "Unpaid Invoices")
             End If
             Return label
         End Get
@@ -768,7 +768,7 @@ Public Class Configuration_SelectJobManifestViewModel
         Get
             Dim label As String = ""
             If Not UserGetLabelDsc(NameOf(UnsignedSLAs), label) Then
-                label = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString(NameOf(UnsignedSLAs), "Unsigned SLAs")
+                label = Xperios.ViewModels.XperiosLanguage.GetLanguageString(NameOf(UnsignedSLAs), "Unsigned SLAs")
             End If
             Return label
         End Get

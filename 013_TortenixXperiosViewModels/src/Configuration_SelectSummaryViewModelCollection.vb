@@ -11,7 +11,7 @@ Imports Tortenix.Xperios.Models
 ''' ListBaseViewModelCollection. It is compiled only when _PXCLOUD is not defined.
 ''' </summary>
 Public Class Configuration_SelectSummaryViewModelCollection
-    Inherits Global.Tortenix.Xperios.Core.ListBaseViewModelCollection(Of Global.Tortenix.Xperios.ViewModels.Configuration_SelectSummaryViewModel)
+    Inherits ListBaseViewModelCollection(Of Global.Tortenix.Xperios.ViewModels.Configuration_SelectSummaryViewModel)
 
     ''' <summary>
     ''' Stand-alone construction: no root or parent is set here, and IsDependancyViewModel is

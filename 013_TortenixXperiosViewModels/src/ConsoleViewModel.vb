@@ -409,6 +409,195 @@ Partial Public Class ConsoleViewModel
 		End Set
 	End Property
 
+	''' <summary>
+	''' The container on the right of the menu that shows the chosen record card, list, dialog or report.
+	''' </summary>
+	Private m_DisplayContainerViewModel As DisplayContainerViewModel
+	Public Property DisplayContainerViewModel As DisplayContainerViewModel Implements IConsoleViewModel.DisplayContainerViewModel
+		Get
+			Return m_DisplayContainerViewModel
+		End Get
+		Set
+			If ChangePropertyValue(m_DisplayContainerViewModel, Value) Then
+				RaisePropertyChanged(NameOf(DisplayContainerViewModel))
+			End If
+		End Set
+	End Property
+
+	''' <summary>
+	''' Display mode of the container on the right of the menu. Home brings up a new welcome image.
+	''' </summary>
+	Public Property DisplayMode As ConsoleViewDisplayModeEnum Implements IConsoleViewModel.DisplayMode
+		Get
+			Return m_DisplayMode
+		End Get
+		Set
+			If ChangePropertyValue(m_DisplayMode, Value) Then
+				RaisePropertyChanged(NameOf(DisplayMode))
+				RaisePropertyChanged(NameOf(DisplayDataContainerVisible))
+				RaisePropertyChanged(NameOf(DisplayHomeVisible))
+				RaisePropertyChanged(NameOf(DisplayHomeAnimate))
+				ShowNewsPanel = False
+				ShowInformationPanel = False
+			End If
+			If Value = ConsoleViewDisplayModeEnum.Home Then
+				LastHomeDisplay = DateTime.MinValue
+				RaisePropertyChanged("ProductWelcomeImageStream")
+			End If
+		End Set
+	End Property
+
+	''' <summary>
+	''' Status bar text for a system maintenance window; empty when none is due.
+	''' </summary>
+	Private m_SystemMaintenanceMode As String = ""
+	Public Property SystemMaintenanceMode As String Implements IConsoleViewModel.SystemMaintenanceMode
+		Get
+			Return m_SystemMaintenanceMode
+		End Get
+		Set
+			If ChangePropertyValue(m_SystemMaintenanceMode, Value) Then
+				RaisePropertyChanged(NameOf(SystemMaintenanceMode))
+			End If
+		End Set
+	End Property
+
+	Public Property ProgressMessage As String Implements IConsoleViewModel.ProgressMessage
+		Get
+			Return m_ProgressMessage
+		End Get
+		Set
+			If ChangePropertyValue(m_ProgressMessage, Value) Then
+				RaisePropertyChanged(NameOf(ProgressMessage))
+			End If
+		End Set
+	End Property
+
+	Public Property FluidProgressBarVisible As Boolean Implements IConsoleViewModel.FluidProgressBarVisible
+		Get
+			Return m_FluidProgressBarVisible
+		End Get
+		Set
+			If ChangePropertyValue(m_FluidProgressBarVisible, Value) Then
+				RaisePropertyChanged(NameOf(FluidProgressBarVisible))
+			End If
+		End Set
+	End Property
+
+	Public Property InformationMessage As String Implements IConsoleViewModel.InformationMessage
+		Get
+			Return m_InformationMessage
+		End Get
+		Set
+			If ChangePropertyValue(m_InformationMessage, Value) Then
+				RaisePropertyChanged(NameOf(InformationMessage))
+			End If
+		End Set
+	End Property
+
+	Public Property LoggedIn As Boolean Implements IConsoleViewModel.LoggedIn
+		Get
+			Return m_LoggedIn
+		End Get
+		Set
+			If ChangePropertyValue(m_LoggedIn, Value) Then
+				RaisePropertyChanged(NameOf(LoggedIn))
+				RaisePropertyChanged("UserName")
+				RaisePropertyChanged("UserNameAbbrv")
+				RaisePropertyChanged("SwitchDatabaseVisible")
+				RaisePropertyChanged("LogInOutLabelVisible")
+			End If
+		End Set
+	End Property
+
+	Private m_DatabaseIsOpen As Boolean
+	Public Property DatabaseIsOpen As Boolean Implements IConsoleViewModel.DatabaseIsOpen
+		Get
+			Return m_DatabaseIsOpen
+		End Get
+		Set
+			If ChangePropertyValue(m_DatabaseIsOpen, Value) Then
+				RaisePropertyChanged(NameOf(DatabaseIsOpen))
+				RaisePropertyChanged("SwitchDatabaseVisible")
+			End If
+		End Set
+	End Property
+
+	''' <summary>
+	''' Tables synchronised so far, listed in the information panel while it is open.
+	''' </summary>
+	Private m_SyncTableList As List(Of SyncProgressViewModel) = New List(Of SyncProgressViewModel)
+	Public Property SyncTableList As List(Of SyncProgressViewModel) Implements IConsoleViewModel.SyncTableList
+		Get
+			Return m_SyncTableList
+		End Get
+		Set
+			If ChangePropertyValue(m_SyncTableList, Value) Then
+				RaisePropertyChanged(NameOf(SyncTableList))
+			End If
+		End Set
+	End Property
+
+	Private m_ShowSyncProgress As Boolean
+	Public Property ShowSyncProgress As Boolean Implements IConsoleViewModel.ShowSyncProgress
+		Get
+			Return m_ShowSyncProgress
+		End Get
+		Set
+			If ChangePropertyValue(m_ShowSyncProgress, Value) Then
+				RaisePropertyChanged(NameOf(ShowSyncProgress))
+			End If
+		End Set
+	End Property
+
+	Private m_ShowSyncUploadProgress As Boolean
+	Public Property ShowSyncUploadProgress As Boolean Implements IConsoleViewModel.ShowSyncUploadProgress
+		Get
+			Return m_ShowSyncUploadProgress
+		End Get
+		Set
+			If ChangePropertyValue(m_ShowSyncUploadProgress, Value) Then
+				RaisePropertyChanged(NameOf(ShowSyncUploadProgress))
+			End If
+		End Set
+	End Property
+
+	Private m_SyncUploadProgress As Integer
+	Public Property SyncUploadProgress As Integer Implements IConsoleViewModel.SyncUploadProgress
+		Get
+			Return m_SyncUploadProgress
+		End Get
+		Set
+			If ChangePropertyValue(m_SyncUploadProgress, Value) Then
+				RaisePropertyChanged(NameOf(SyncUploadProgress))
+			End If
+		End Set
+	End Property
+
+	Private m_ShowSyncDownloadProgress As Boolean
+	Public Property ShowSyncDownloadProgress As Boolean Implements IConsoleViewModel.ShowSyncDownloadProgress
+		Get
+			Return m_ShowSyncDownloadProgress
+		End Get
+		Set
+			If ChangePropertyValue(m_ShowSyncDownloadProgress, Value) Then
+				RaisePropertyChanged(NameOf(ShowSyncDownloadProgress))
+			End If
+		End Set
+	End Property
+
+	Private m_SyncDownloadProgress As Integer
+	Public Property SyncDownloadProgress As Integer Implements IConsoleViewModel.SyncDownloadProgress
+		Get
+			Return m_SyncDownloadProgress
+		End Get
+		Set
+			If ChangePropertyValue(m_SyncDownloadProgress, Value) Then
+				RaisePropertyChanged(NameOf(SyncDownloadProgress))
+			End If
+		End Set
+	End Property
+
 	Private m_SelectedMenuItem As MenuItem
 	Public Property SelectedMenuItem As MenuItem
 		Get

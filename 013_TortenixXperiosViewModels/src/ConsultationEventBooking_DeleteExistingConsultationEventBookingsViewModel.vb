@@ -144,7 +144,7 @@ Public Class ConsultationEventBooking_DeleteExistingConsultationEventBookingsVie
             Dim LabelDsc As String = ""
             ' A user-defined label takes priority over the language string.
             If UserGetLabelDsc("Deleted", LabelDsc) Then Return LabelDsc
-            Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("Deleted", "Deleted")
+            Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("Deleted", "Deleted")
         End Get
     End Property
     Public ReadOnly Property Deleted_Visible As Boolean

@@ -65,7 +65,7 @@ Public Partial Class ConsultationEventSession_DeleteConsultationEventSessionBook
             ' A label from user code takes priority. Otherwise the language string is used, with
             ' "Bookings Count" as the default.
             If Not Me.UserGetLabelDsc(NameOf(Me.BookingsCount), label) Then ' No label returned from user's code..
-                label = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString(NameOf(Me.BookingsCount), "Bookings Count")
+                label = Xperios.ViewModels.XperiosLanguage.GetLanguageString(NameOf(Me.BookingsCount), "Bookings Count")
             End If
 
             Return label

@@ -211,7 +211,7 @@ Partial Public Class ConsultationEventViewModel
     ''' Studycheck. Only the ServiceType lookup is filtered here; every other lookup goes to the
     ''' base class.
     ''' </summary>
-    Public Overrides Function FilterLookup(Of T)(LKName As String, LKList As List(Of T)) As List(Of T)  'Impose a contextual filter on lookups. Example use ResultType as a parent for ResultSet
+    Public Overrides Function FilterLookup(Of T As ILKBaseViewModel)(LKName As String, LKList As List(Of T)) As List(Of T)  'Impose a contextual filter on lookups. Example use ResultType as a parent for ResultSet
         Select Case LKName
             Case "ServiceType"
                 ' Pupil, Tutor and any unknown code return Nothing rather than a list. Codes 3 to

@@ -8,13 +8,13 @@ Imports Tortenix.Xperios.Models
 ''' its own.
 ''' </summary>
 Public Class ContactActivityViewModelCollection
-    Inherits Xperios.Core.ListBaseViewModelCollection(Of Xperios.ViewModels.ContactActivityViewModel)
+    Inherits ListBaseViewModelCollection(Of Xperios.ViewModels.ContactActivityViewModel)
 
     ''' <summary>
     ''' IsDependancyViewModel defaults to True, so a caller that wants the collection to load its
     ''' own lookups must pass False.
     ''' </summary>
-    Public Sub New(ByVal RootViewModel As Xperios.Core.IUpdateableViewModel, ByVal ParentViewModel As Xperios.Core.IUpdateableViewModel, Optional ByVal IsDependancyViewModel As Boolean = True)
+    Public Sub New(ByVal RootViewModel As IUpdateableViewModel, ByVal ParentViewModel As IUpdateableViewModel, Optional ByVal IsDependancyViewModel As Boolean = True)
         Me.SetRootViewModel(RootViewModel)
         Me.ParentViewModel = ParentViewModel
         Me.IsDependancyViewModel = IsDependancyViewModel

@@ -863,7 +863,7 @@ End Property
 
 #Region " Parent Properties "
 
-Public ReadOnly Property ParentUpdateableViewModel As Core.ViewModels.IUpdateableViewModel
+Public ReadOnly Property ParentUpdateableViewModel As IUpdateableViewModel
     Get
         ' A detached or design-time item has no parent, so Nothing is returned instead of
         ' throwing.
@@ -872,7 +872,7 @@ Public ReadOnly Property ParentUpdateableViewModel As Core.ViewModels.IUpdateabl
     End Get
 End Property
 
-Public ReadOnly Property ParentContainerViewModel As Core.ViewModels.IContainerViewModel
+Public ReadOnly Property ParentContainerViewModel As IContainerViewModel
     Get
         If ParentCollection Is Nothing Then Return Nothing
         Return ParentCollection.ParentContainerViewModel

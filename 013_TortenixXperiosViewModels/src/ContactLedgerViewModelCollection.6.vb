@@ -3,7 +3,7 @@ Imports Tortenix.Xperios.Core
 Partial Public Class ContactLedgerViewModelCollection
     Inherits ListBaseViewModelCollection(Of IContactLedgerViewModel)
     Implements IContactLedgerViewModelCollection
-    Implements Models.IExcelViewModel
+    Implements IExcelViewModel
 
     Public Overrides Async Function CurrentListViewModelChangedAsync(value As IContactLedgerViewModel) As Task(Of Boolean)
         Using Coord = ToolbarCoordinator.BeginScope

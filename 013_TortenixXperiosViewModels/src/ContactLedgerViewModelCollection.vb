@@ -254,6 +254,8 @@ Partial Public Class ContactLedgerViewModelCollection
         End Set
     End Property
 
+    Property GetFilteredDataAction As Func(Of List(Of Object)) Implements IExcelViewModel.GetFilteredDataAction
+
     Public Property LastAction As String
 
         Get

@@ -3,7 +3,7 @@ Imports Tortenix.Core
 Imports Tortenix.Core.ViewModels
 
 Public Class Contact_SelectDashBoardSummaryByContact_ActivityGroupDscViewModelCollection
-  Inherits Core.ViewModels.ListBaseViewModelCollection(Of Contact_SelectDashBoardSummaryByContact_ActivityGroupDscViewModel)
+  Inherits ListBaseViewModelCollection(Of Contact_SelectDashBoardSummaryByContact_ActivityGroupDscViewModel)
 
 
 #Region "Constructors"
@@ -23,7 +23,7 @@ Public Class Contact_SelectDashBoardSummaryByContact_ActivityGroupDscViewModelCo
   ''' For use only by Independent DocumentView or PopUpControl ViewModels (Optional parameter for ParentViewModel)
   ''' </summary>
   ''' 
-  Sub New(ByVal ParentContainerViewModel As Core.ViewModels.IContainerViewModel)
+  Sub New(ByVal ParentContainerViewModel As IContainerViewModel)
 
     ParentUpdateableViewModel = Nothing
     ParentViewModel = Nothing  ' Apparently there's no benefit in functionvbue setting, as just 'doesn't work', must be done seperately  
@@ -40,9 +40,9 @@ Public Class Contact_SelectDashBoardSummaryByContact_ActivityGroupDscViewModelCo
   ''' For use by Dependancy Views and Dependancy ViewModels (ParentViewModel Optional, defaults of ParentModel). Explicit call required
   ''' </summary>
   ''' 
-  Sub New(ByVal ParentUpdateableViewModel As Core.ViewModels.IUpdateableViewModel,
-                 ByVal ParentContainerViewModel As Core.ViewModels.IContainerViewModel,
-                 Optional ByVal ParentViewModel As Core.ViewModels.IUpdateableViewModel = Nothing)
+  Sub New(ByVal ParentUpdateableViewModel As IUpdateableViewModel,
+                 ByVal ParentContainerViewModel As IContainerViewModel,
+                 Optional ByVal ParentViewModel As IUpdateableViewModel = Nothing)
 
     ' Set links to Parent ViewModels
     Me.ParentUpdateableViewModel = ParentUpdateableViewModel

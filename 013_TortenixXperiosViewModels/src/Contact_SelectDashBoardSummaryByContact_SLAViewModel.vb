@@ -13,7 +13,7 @@ Imports System.Runtime
 ''' ItemModel. In design mode the getters return fixed placeholders instead.
 ''' </summary>
 Public Class Contact_SelectDashBoardSummaryByContact_SLAViewModel
-    Inherits Core.ViewModels.ListItemBaseViewModel
+    Inherits ListItemBaseViewModel
 
 
 #Region " Constructors "

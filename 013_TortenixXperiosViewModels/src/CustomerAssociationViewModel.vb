@@ -3,7 +3,7 @@ Option Explicit On
 Option Infer Off
 
 Partial Public Class CustomerAssociationViewModel
-    Inherits Core.ListModifyItemBaseViewModel
+    Inherits ListModifyItemBaseViewModel
 
     Public ReadOnly Property ParentCollection As CustomerAssociationViewModelCollection
         Get

@@ -137,7 +137,7 @@ Partial Public Class DLAdjustmentViewModel
         Get
             Dim ret As String = ""
             If Not Me.UserGetLabelDsc("ServiceType_ProgressPupils", ret) Then
-                ret = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ProgressPupils", "Progress Pupils")
+                ret = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("ProgressPupils", "Progress Pupils")
             End If
             Return ret
         End Get

@@ -20,7 +20,7 @@ Public Class DLAdjustment_GenerateCreditsFromMissingLessonsViewModelCollection :
     ''' Top-level use: no updateable or view parent, and not a dependency, so the list hangs
     ''' only off its container.
     ''' </summary>
-    Public Sub New(ByVal ParentContainerViewModel As Core.ViewModels.IContainerViewModel)
+    Public Sub New(ByVal ParentContainerViewModel As IContainerViewModel)
         MyBase.New()
         Me.ParentUpdateableViewModel = Nothing
         Me.ParentViewModel = Nothing
@@ -33,7 +33,7 @@ Public Class DLAdjustment_GenerateCreditsFromMissingLessonsViewModelCollection :
     ''' When no separate ParentViewModel is given, the updateable parent also serves as the view
     ''' parent.
     ''' </summary>
-    Public Sub New(ByVal ParentUpdateableViewModel As Core.ViewModels.IUpdateableViewModel, ByVal ParentContainerViewModel As Core.ViewModels.IContainerViewModel, Optional ByVal ParentViewModel As Core.ViewModels.IUpdateableViewModel = Nothing)
+    Public Sub New(ByVal ParentUpdateableViewModel As IUpdateableViewModel, ByVal ParentContainerViewModel As IContainerViewModel, Optional ByVal ParentViewModel As IUpdateableViewModel = Nothing)
         MyBase.New()
         Me.ParentUpdateableViewModel = ParentUpdateableViewModel
         If ParentViewModel Is Nothing Then
@@ -154,7 +154,7 @@ Public Class DLAdjustment_GenerateCreditsFromMissingLessonsViewModel : Inherits 
             ' A user-defined label wins; otherwise the language lookup is used, with the
             ' English text as fallback.
             If UserGetLabelDsc("ContactActivity", lblString) <> True Then
-                lblString = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ContactActivity", "Contact Activity")
+                lblString = Xperios.ViewModels.XperiosLanguage.GetLanguageString("ContactActivity", "Contact Activity")
             End If
             Return lblString
         End Get
@@ -250,7 +250,7 @@ Public Class DLAdjustment_GenerateCreditsFromMissingLessonsViewModel : Inherits 
         Get
             Dim lblString As String = ""
             If UserGetLabelDsc("ErrorMessage", lblString) <> True Then
-                lblString = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ErrorMessage", "Error Message")
+                lblString = Xperios.ViewModels.XperiosLanguage.GetLanguageString("ErrorMessage", "Error Message")
             End If
             Return lblString
         End Get
@@ -329,7 +329,7 @@ Public Class DLAdjustment_GenerateCreditsFromMissingLessonsViewModel : Inherits 
         Get
             Dim lblString As String = ""
             If UserGetLabelDsc("ErrorNumber", lblString) <> True Then
-                lblString = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ErrorNumber", "Error Number")
+                lblString = Xperios.ViewModels.XperiosLanguage.GetLanguageString("ErrorNumber", "Error Number")
             End If
             Return lblString
         End Get
@@ -386,7 +386,7 @@ Public Class DLAdjustment_GenerateCreditsFromMissingLessonsViewModel : Inherits 
     ''' <summary>
     ''' Taken from the parent collection; Nothing when the row has none, as in design mode.
     ''' </summary>
-    Public ReadOnly Property ParentUpdateableViewModel As Core.ViewModels.IUpdateableViewModel
+    Public ReadOnly Property ParentUpdateableViewModel As IUpdateableViewModel
         Get
             If Me.ParentCollection Is Nothing Then
                 Return Nothing
@@ -396,7 +396,7 @@ Public Class DLAdjustment_GenerateCreditsFromMissingLessonsViewModel : Inherits 
         End Get
     End Property
 
-    Public ReadOnly Property ParentContainerViewModel As Core.ViewModels.IContainerViewModel
+    Public ReadOnly Property ParentContainerViewModel As IContainerViewModel
         Get
             If Me.ParentCollection Is Nothing Then
                 Return Nothing

@@ -2246,7 +2246,7 @@ Public Class DLAdjustment_SelectBreakdownByTransIDViewModel
 
 #End Region
 
-    Public ReadOnly Property ParentUpdateableViewModel As Core.ViewModels.IUpdateableViewModel
+    Public ReadOnly Property ParentUpdateableViewModel As IUpdateableViewModel
         Get
             ' This returns Nothing for a row without a parent collection, which includes every row
             ' built in design mode.
@@ -2258,7 +2258,7 @@ Public Class DLAdjustment_SelectBreakdownByTransIDViewModel
         End Get
     End Property
 
-    Public ReadOnly Property ParentContainerViewModel As Core.ViewModels.IContainerViewModel
+    Public ReadOnly Property ParentContainerViewModel As IContainerViewModel
         Get
             ' This returns Nothing for a row without a parent collection, which includes every row
             ' built in design mode.

@@ -211,7 +211,7 @@ Partial Public Class DLInvoiceLineViewModel
         Get
             Dim Label As String = ""
             If Me.UserGetLabelDsc("Remission_RemissionFullDsc", Label) = False Then
-                Label = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("RemissionFullDsc", "Remission Full")
+                Label = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("RemissionFullDsc", "Remission Full")
             End If
             Return Label
         End Get
@@ -284,7 +284,7 @@ Partial Public Class DLInvoiceLineViewModel
         Get
             Dim Label As String = ""
             If Me.UserGetLabelDsc("Remission_RemissionType", Label) = False Then
-                Label = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("RemissionType", "Remission Type")
+                Label = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("RemissionType", "Remission Type")
             End If
             Return Label
         End Get
@@ -374,7 +374,7 @@ Partial Public Class DLInvoiceLineViewModel
         Get
             Dim Label As String = ""
             If Me.UserGetLabelDsc("Remission_RemissionValue", Label) = False Then
-                Label = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("RemissionValue", "Remission Value")
+                Label = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("RemissionValue", "Remission Value")
             End If
             Return Label
         End Get

@@ -11,7 +11,7 @@ Partial Public Class DLInvoiceLineViewModel
     ''' an ILKServiceTypeViewModel, so the list passed under this name must hold that type. Other
     ''' lookup names go to the base filter unchanged.
     ''' </summary>
-    Public Overrides Function FilterLookup(Of T)(ByVal LKName As String, ByVal LKList As List(Of T)) As List(Of T)
+    Public Overrides Function FilterLookup(Of T As ILKBaseViewModel)(ByVal LKName As String, ByVal LKList As List(Of T)) As List(Of T)
         Select Case LKName
             Case "ServiceType"
                 If DLInvoiceViewModel IsNot Nothing Then

@@ -426,7 +426,7 @@ Partial Public Class DLInvoiceViewModel
                 Return MyBase.UserCodeCheckVisibility(PropertyName)
         End Select
     End Function
-    Public Overrides Function FilterLookup(Of T)(LKName As String, LKList As List(Of T)) As List(Of T)
+    Public Overrides Function FilterLookup(Of T As ILKBaseViewModel)(LKName As String, LKList As List(Of T)) As List(Of T)
         Select Case LKName
             Case "AcademicYearTerm"
                 ' Only terms in effect on DataProxyBulkQuery.LookupToday are offered. Each

@@ -18,7 +18,7 @@ Public Class DLInvoice_SelectDashboardDisplayByDebtorDateViewModelCollection
 		MyBase.ParentContainerViewModel = ParentContainerViewModel
 		InitialiseViewModel()
 	End Sub
-	Public Sub New(ParentUpdateableViewModel As IUpdateableViewModel, ParentContainerViewModel As core.ViewModels.IContainerViewModel, Optional ByVal ParentViewModel As IUpdateableViewModel = Nothing)
+	Public Sub New(ParentUpdateableViewModel As IUpdateableViewModel, ParentContainerViewModel As IContainerViewModel, Optional ByVal ParentViewModel As IUpdateableViewModel = Nothing)
 		MyBase.ParentUpdateableViewModel = ParentUpdateableViewModel
 		' ParentViewModel falls back to ParentUpdateableViewModel when none is given.
 		MyBase.ParentViewModel = If(ParentViewModel Is Nothing, ParentUpdateableViewModel, ParentViewModel)

@@ -7,7 +7,7 @@ Public Class DLInvoice_SelectDashboardDisplayByDebtorDate_TransTypeViewModelColl
     ' do nothing, property for a list
   End Sub
 
-  Public Sub New(ParentContainerViewModel As Core.ViewModels.IContainerViewModel)
+  Public Sub New(ParentContainerViewModel As IContainerViewModel)
     Me.ParentUpdateableViewModel = Nothing
     Me.ParentViewModel = Nothing
     IsDependancyViewModel = False
@@ -20,9 +20,9 @@ Public Class DLInvoice_SelectDashboardDisplayByDebtorDate_TransTypeViewModelColl
   ''' <param name="ParentUpdateableViewModel">Every ViewModel </param>
   ''' <param name="ParentViewModel"></param>    
   ''' <param name="ParentContainerViewModel"></param>
-  Public Sub New(ByVal ParentUpdateableViewModel As Core.ViewModels.IUpdateableViewModel, _
-             ByVal ParentContainerViewModel As Core.ViewModels.IContainerViewModel, _
-             Optional ParentViewModel As Core.ViewModels.IUpdateableViewModel = Nothing)
+  Public Sub New(ByVal ParentUpdateableViewModel As IUpdateableViewModel, _
+             ByVal ParentContainerViewModel As IContainerViewModel, _
+             Optional ParentViewModel As IUpdateableViewModel = Nothing)
     Me.ParentUpdateableViewModel = ParentUpdateableViewModel
     ' If no separate parent is given, the updateable parent doubles as the parent view model.
     Me.ParentViewModel = If(ParentViewModel Is Nothing, ParentUpdateableViewModel, ParentViewModel)

@@ -3,7 +3,7 @@ Option Strict On
 Imports Tortenix.Xperios.Models
 
 Public Class DLInvoice_SelectDashboardDisplayByDebtorViewModelCollection
-	Inherits Core.ViewModels.ListBaseViewModelCollection(Of DLInvoice_SelectDashboardDisplayByDebtorViewModel)
+	Inherits ListBaseViewModelCollection(Of DLInvoice_SelectDashboardDisplayByDebtorViewModel)
 
 	Public Sub New()
 		MyBase.New
@@ -12,7 +12,7 @@ Public Class DLInvoice_SelectDashboardDisplayByDebtorViewModelCollection
 	''' <summary>
 	''' Create a Container with the provided ContainerViewModel.
 	''' </summary>
-	Public Sub New(ParentContainerViewModel As Core.ViewModels.IContainerViewModel)
+	Public Sub New(ParentContainerViewModel As IContainerViewModel)
 		MyBase.New
 		' A container list has no parent view models and is not a dependency list.
 		Me.ParentUpdateableViewModel = Nothing
@@ -26,7 +26,7 @@ Public Class DLInvoice_SelectDashboardDisplayByDebtorViewModelCollection
 	''' <summary>
 	''' Create a Dependency list with the provided ParentUpdateableViewModel and a ContainerViewModel.
 	''' </summary>
-	Public Sub New(ByVal ParentUpdateableViewModel As Core.ViewModels.IUpdateableViewModel, ParentContainerViewModel As Core.ViewModels.IContainerViewModel, Optional ParentViewModel As Core.ViewModels.IUpdateableViewModel = Nothing)
+	Public Sub New(ByVal ParentUpdateableViewModel As IUpdateableViewModel, ParentContainerViewModel As IContainerViewModel, Optional ParentViewModel As IUpdateableViewModel = Nothing)
 		MyBase.New
 		Me.ParentUpdateableViewModel = ParentUpdateableViewModel
 		' When no ParentViewModel is given, it falls back to ParentUpdateableViewModel.

@@ -13,7 +13,7 @@ Public Class DLInvoice_SelectDashboardDisplayByDebtor_TransTypeViewModelCollecti
     MyBase.New()
   End Sub
 
-  Public Sub New(ParentContainerViewModel As Core.ViewModels.IContainerViewModel)
+  Public Sub New(ParentContainerViewModel As IContainerViewModel)
     MyBase.New()
     ' A list under a container alone has no parent item.
     MyBase.ParentUpdateableViewModel = Nothing
@@ -23,7 +23,7 @@ Public Class DLInvoice_SelectDashboardDisplayByDebtor_TransTypeViewModelCollecti
     InitialiseViewModel()
   End Sub
 
-  Public Sub New(ParentUpdateableViewModel As Core.ViewModels.IUpdateableViewModel, ParentContainerViewModel As Core.ViewModels.IContainerViewModel, Optional ByVal ParentViewModel As Core.ViewModels.IUpdateableViewModel = Nothing)
+  Public Sub New(ParentUpdateableViewModel As IUpdateableViewModel, ParentContainerViewModel As IContainerViewModel, Optional ByVal ParentViewModel As IUpdateableViewModel = Nothing)
     MyBase.New()
     MyBase.ParentUpdateableViewModel = ParentUpdateableViewModel
     ' When no separate parent is passed, the updateable parent also serves as the parent view

@@ -67,7 +67,7 @@ Public Class DLInvoice_SelectDashboardWalletByDebtorViewModel
                 ' Read the old value before ChangePropertyValue runs, so PropertyModified receives
                 ' the value from before the edit.
                 Dim CurrentValue As Integer = Me.ItemModel.AcademicYearNo
-                If MyBase.ChangePropertyValue(ReferenceValue:=Me.ItemModel.AcademicYearNo, NewValue:=value, "AcademicYearNo") = True Then
+                If MyBase.ChangePropertyValue(Me.ItemModel.AcademicYearNo, value, "AcademicYearNo") = True Then
                     MyBase.RaisePropertyChanged("AcademicYearNo")
                 End If
                 ' Runs whether or not ChangePropertyValue reported a change. Assigning the same
@@ -147,7 +147,7 @@ Public Class DLInvoice_SelectDashboardWalletByDebtorViewModel
         Set(value As Integer)
             If Me.ItemModel Is Nothing = False Then
                 Dim CurrentValue As Integer = Me.ItemModel.CardAttached
-                If MyBase.ChangePropertyValue(ReferenceValue:=Me.ItemModel.CardAttached, NewValue:=value, "CardAttached") = True Then
+                If MyBase.ChangePropertyValue(Me.ItemModel.CardAttached, value, "CardAttached") = True Then
                     MyBase.RaisePropertyChanged("CardAttached")
                 End If
                 Me.ItemModel.MarkAsModified()
@@ -220,7 +220,7 @@ Public Class DLInvoice_SelectDashboardWalletByDebtorViewModel
             If value Is Nothing = False Then
                 If Me.ItemModel Is Nothing = False Then
                     Dim CurrentValue As String = Me.ItemModel.CardType
-                    If MyBase.ChangePropertyValue(ReferenceValue:=Me.ItemModel.CardType, NewValue:=value, "CardType") = True Then
+                    If MyBase.ChangePropertyValue(Me.ItemModel.CardType, value, "CardType") = True Then
                         MyBase.RaisePropertyChanged("CardType")
                     End If
                     Me.ItemModel.MarkAsModified()
@@ -314,7 +314,7 @@ Public Class DLInvoice_SelectDashboardWalletByDebtorViewModel
                 Dim CurrentValue As Date? = Me.ItemModel.DueDate
                 ' The formatted text and the visibility both derive from DueDate, so they are
                 ' notified only when the value really changed.
-                If MyBase.ChangePropertyValue(ReferenceValue:=Me.ItemModel.DueDate, NewValue:=value, "DueDate") = True Then
+                If MyBase.ChangePropertyValue(Me.ItemModel.DueDate, value, "DueDate") = True Then
                     MyBase.RaisePropertyChanged("DueDate")
                     MyBase.RaisePropertyChanged("DueDate_Formatted")
                     MyBase.RaisePropertyChanged("DueDate_Visible")
@@ -406,7 +406,7 @@ Public Class DLInvoice_SelectDashboardWalletByDebtorViewModel
             If value Is Nothing = False Then
                 If Me.ItemModel Is Nothing = False Then
                     Dim CurrentValue As String = Me.ItemModel.Expires
-                    If MyBase.ChangePropertyValue(ReferenceValue:=Me.ItemModel.Expires, NewValue:=value, "Expires") = True Then
+                    If MyBase.ChangePropertyValue(Me.ItemModel.Expires, value, "Expires") = True Then
                         MyBase.RaisePropertyChanged("Expires")
                     End If
                     Me.ItemModel.MarkAsModified()
@@ -479,7 +479,7 @@ Public Class DLInvoice_SelectDashboardWalletByDebtorViewModel
             If value Is Nothing = False Then
                 If Me.ItemModel Is Nothing = False Then
                     Dim CurrentValue As String = Me.ItemModel.InvoiceHeading
-                    If MyBase.ChangePropertyValue(ReferenceValue:=Me.ItemModel.InvoiceHeading, NewValue:=value, "InvoiceHeading") = True Then
+                    If MyBase.ChangePropertyValue(Me.ItemModel.InvoiceHeading, value, "InvoiceHeading") = True Then
                         MyBase.RaisePropertyChanged("InvoiceHeading")
                     End If
                     Me.ItemModel.MarkAsModified()
@@ -550,7 +550,7 @@ Public Class DLInvoice_SelectDashboardWalletByDebtorViewModel
         Set(value As Guid)
             If Me.ItemModel Is Nothing = False Then
                 Dim CurrentValue As Guid = Me.ItemModel.InvoiceTransID
-                If MyBase.ChangePropertyValue(ReferenceValue:=Me.ItemModel.InvoiceTransID, NewValue:=value, "InvoiceTransID") = True Then
+                If MyBase.ChangePropertyValue(Me.ItemModel.InvoiceTransID, value, "InvoiceTransID") = True Then
                     MyBase.RaisePropertyChanged("InvoiceTransID")
                 End If
                 Me.ItemModel.MarkAsModified()
@@ -623,7 +623,7 @@ Public Class DLInvoice_SelectDashboardWalletByDebtorViewModel
             If value Is Nothing = False Then
                 If Me.ItemModel Is Nothing = False Then
                     Dim CurrentValue As String = Me.ItemModel.Last4Digits
-                    If MyBase.ChangePropertyValue(ReferenceValue:=Me.ItemModel.Last4Digits, NewValue:=value, "Last4Digits") = True Then
+                    If MyBase.ChangePropertyValue(Me.ItemModel.Last4Digits, value, "Last4Digits") = True Then
                         MyBase.RaisePropertyChanged("Last4Digits")
                     End If
                     Me.ItemModel.MarkAsModified()
@@ -711,7 +711,7 @@ Public Class DLInvoice_SelectDashboardWalletByDebtorViewModel
         Set(value As Decimal?)
             If Me.ItemModel Is Nothing = False Then
                 Dim CurrentValue As Decimal? = Me.ItemModel.NextInstalment
-                If MyBase.ChangePropertyValue(ReferenceValue:=Me.ItemModel.NextInstalment, NewValue:=value, "NextInstalment") = True Then
+                If MyBase.ChangePropertyValue(Me.ItemModel.NextInstalment, value, "NextInstalment") = True Then
                     ' The formatted text and the visibility both derive from the value, so both
                     ' are notified alongside it.
                     MyBase.RaisePropertyChanged("NextInstalment")
@@ -805,7 +805,7 @@ Public Class DLInvoice_SelectDashboardWalletByDebtorViewModel
         Set(value As Guid?)
             If Me.ItemModel Is Nothing = False Then
                 Dim CurrentValue As Guid? = Me.ItemModel.NextInstalmentID
-                If MyBase.ChangePropertyValue(ReferenceValue:=Me.ItemModel.NextInstalmentID, NewValue:=value, "NextInstalmentID") = True Then
+                If MyBase.ChangePropertyValue(Me.ItemModel.NextInstalmentID, value, "NextInstalmentID") = True Then
                     ' Visibility depends on HasValue, so it is notified with the value.
                     MyBase.RaisePropertyChanged("NextInstalmentID")
                     MyBase.RaisePropertyChanged("NextInstalmentID_Visible")
@@ -911,7 +911,7 @@ Public Class DLInvoice_SelectDashboardWalletByDebtorViewModel
         Set(value As Decimal?)
             If Me.ItemModel Is Nothing = False Then
                 Dim CurrentValue As Decimal? = Me.ItemModel.OutstandingDebt
-                If MyBase.ChangePropertyValue(ReferenceValue:=Me.ItemModel.OutstandingDebt, NewValue:=value, "OutstandingDebt") = True Then
+                If MyBase.ChangePropertyValue(Me.ItemModel.OutstandingDebt, value, "OutstandingDebt") = True Then
                     ' The formatted text and the visibility both derive from the value, so both
                     ' are notified alongside it.
                     MyBase.RaisePropertyChanged("OutstandingDebt")
@@ -1013,7 +1013,7 @@ Public Class DLInvoice_SelectDashboardWalletByDebtorViewModel
         Set(value As Decimal?)
             If Me.ItemModel Is Nothing = False Then
                 Dim CurrentValue As Decimal? = Me.ItemModel.PaidValue
-                If MyBase.ChangePropertyValue(ReferenceValue:=Me.ItemModel.PaidValue, NewValue:=value, "PaidValue") = True Then
+                If MyBase.ChangePropertyValue(Me.ItemModel.PaidValue, value, "PaidValue") = True Then
                     ' The formatted text and the visibility both derive from the value, so both
                     ' are notified alongside it.
                     MyBase.RaisePropertyChanged("PaidValue")
@@ -1103,7 +1103,7 @@ Public Class DLInvoice_SelectDashboardWalletByDebtorViewModel
         Set(value As Guid?)
             If Me.ItemModel Is Nothing = False Then
                 Dim CurrentValue As Guid? = Me.ItemModel.PaymentSchedule
-                If MyBase.ChangePropertyValue(ReferenceValue:=Me.ItemModel.PaymentSchedule, NewValue:=value, "PaymentSchedule") = True Then
+                If MyBase.ChangePropertyValue(Me.ItemModel.PaymentSchedule, value, "PaymentSchedule") = True Then
                     ' Visibility depends on HasValue, so it is notified with the value.
                     MyBase.RaisePropertyChanged("PaymentSchedule")
                     MyBase.RaisePropertyChanged("PaymentSchedule_Visible")
@@ -1205,7 +1205,7 @@ Public Class DLInvoice_SelectDashboardWalletByDebtorViewModel
         Set(value As Date)
             If Me.ItemModel Is Nothing = False Then
                 Dim CurrentValue As Date = Me.ItemModel.TransDate
-                If MyBase.ChangePropertyValue(ReferenceValue:=Me.ItemModel.TransDate, NewValue:=value, "TransDate") = True Then
+                If MyBase.ChangePropertyValue(Me.ItemModel.TransDate, value, "TransDate") = True Then
                     MyBase.RaisePropertyChanged("TransDate")
                     MyBase.RaisePropertyChanged("TransDate_Formatted")
                 End If
@@ -1277,7 +1277,7 @@ Public Class DLInvoice_SelectDashboardWalletByDebtorViewModel
         Set(value As Integer)
             If Me.ItemModel Is Nothing = False Then
                 Dim CurrentValue As Integer = Me.ItemModel.TransNo
-                If MyBase.ChangePropertyValue(ReferenceValue:=Me.ItemModel.TransNo, NewValue:=value, "TransNo") = True Then
+                If MyBase.ChangePropertyValue(Me.ItemModel.TransNo, value, "TransNo") = True Then
                     MyBase.RaisePropertyChanged("TransNo")
                 End If
                 Me.ItemModel.MarkAsModified()
@@ -1358,7 +1358,7 @@ Public Class DLInvoice_SelectDashboardWalletByDebtorViewModel
         Set(value As Decimal)
             If Me.ItemModel Is Nothing = False Then
                 Dim CurrentValue As Decimal = Me.ItemModel.TransValue
-                If MyBase.ChangePropertyValue(ReferenceValue:=Me.ItemModel.TransValue, NewValue:=value, "TransValue") = True Then
+                If MyBase.ChangePropertyValue(Me.ItemModel.TransValue, value, "TransValue") = True Then
                     MyBase.RaisePropertyChanged("TransValue")
                     MyBase.RaisePropertyChanged("TransValue_Formatted")
                 End If

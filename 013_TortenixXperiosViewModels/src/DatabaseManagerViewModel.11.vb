@@ -34,21 +34,21 @@ Partial Public Class DatabaseManagerViewModel
                             If UMI IsNot Nothing Then
                                 Dim RC2 As ServerReplyContext = Await UMI.Invoke(PDP, {True, SyncBean.ModelList})
                                 If RC2.Success = False Then
-                                    ConsoleViewModel.AddNotification(NotificationTypeEnum.Error_Notification, SyncBean.SyncTable.TableName & " - " & RC2.ErrorContext.Message, "", Nothing)
-                                    Await LogErrorAsync(RC2.ErrorContext)
+                                    XperiosViewModel.ConsoleViewModel.AddNotification(NotificationTypeEnum.Error_Notification, SyncBean.SyncTable.TableName & " - " & RC2.ErrorContext.Message, "", Nothing)
+                                    Await XperiosViewModel.LogErrorAsync(RC2.ErrorContext)
                                 Else
                                     ' Only a successful save passes the records on for further
                                     ' processing.
-                                    RC2 = Await ConsoleViewModel.ProcessUpdatedSyncRecordsAsync(SyncBean.SyncTable.TableName, SyncBean.SyncTable.UseMasterDatabase, SyncBean.ModelList)
+                                    RC2 = Await XperiosViewModel.ConsoleViewModel.ProcessUpdatedSyncRecordsAsync(SyncBean.SyncTable.TableName, SyncBean.SyncTable.UseMasterDatabase, SyncBean.ModelList)
                                 End If
                             Else
-                                ConsoleViewModel.AddNotification(NotificationTypeEnum.Error_Notification, SyncBean.SyncTable.TableName & " - UpdateMethod Not Found - You may need to regen the proxy code", "", Nothing)
-                                Await LogErrorAsync(SyncBean.SyncTable.TableName & " - UpdateMethod Not Found - You may need to regen the proxy code", "Sync", "")
+                                XperiosViewModel.ConsoleViewModel.AddNotification(NotificationTypeEnum.Error_Notification, SyncBean.SyncTable.TableName & " - UpdateMethod Not Found - You may need to regen the proxy code", "", Nothing)
+                                Await XperiosViewModel.LogErrorAsync(SyncBean.SyncTable.TableName & " - UpdateMethod Not Found - You may need to regen the proxy code", "Sync", "")
                             End If
                         End If
                     Catch ex As Exception
-                        ConsoleViewModel.AddNotification(NotificationTypeEnum.Error_Notification, SyncBean.SyncTable.TableName & " - 1593 " & ex.Message, "", Nothing)
-                        LogError(ex, "sync", "")
+                        XperiosViewModel.ConsoleViewModel.AddNotification(NotificationTypeEnum.Error_Notification, SyncBean.SyncTable.TableName & " - 1593 " & ex.Message, "", Nothing)
+                        XperiosViewModel.LogError(ex, "sync", "")
                     End Try
                     ' This runs whether the save above succeeded, failed or threw, so a failing
                     ' table still advances its progress and is still counted down.
@@ -90,8 +90,8 @@ Partial Public Class DatabaseManagerViewModel
             Loop While Not SyncCancellationTokenSource.Token.IsCancellationRequested AndAlso Not SyncUpdateQueue.IsCompleted
         Catch ex As InvalidOperationException
         Catch ex As Exception
-            ConsoleViewModel.AddNotification(NotificationTypeEnum.Error_Notification, "Process Sync Update Queue - " & ex.Message, "", Nothing)
-            LogError(ex, "sync", "")
+            XperiosViewModel.ConsoleViewModel.AddNotification(NotificationTypeEnum.Error_Notification, "Process Sync Update Queue - " & ex.Message, "", Nothing)
+            XperiosViewModel.LogError(ex, "sync", "")
         End Try
     End Function
 
@@ -131,7 +131,7 @@ Partial Public Class DatabaseManagerViewModel
 
     Private Shared Async Function GetXperiosTasksCountAsync() As Task(Of ServerReplyContext)
         Dim NewCnt As Integer = 0
-        Dim TBI = (From X In ConsoleViewModel.HamburgerMenuItems Where X.ToolBarItemKey = "Tasks_Band").FirstOrDefault
+        Dim TBI = (From X In XperiosViewModel.ConsoleViewModel.HamburgerMenuItems Where X.ToolBarItemKey = "Tasks_Band").FirstOrDefault
         For Each TaskType In XperiosViewModel.DesktopTasksViewModel.XperiosTaskTypesList
             Dim VMC As TaskViewModelCollection
             Try
@@ -147,15 +147,15 @@ Partial Public Class DatabaseManagerViewModel
             ' The first failed count ends the pass. Counts already written for earlier types stay,
             ' and the total badge keeps its old value.
             If rc.Success = False Then
-                Await LogErrorAsync(rc.ErrorContext)
+                Await XperiosViewModel.LogErrorAsync(rc.ErrorContext)
                 Return rc
             End If
             NewCnt += VMC.TaskCount
             TaskType.TaskCnt = VMC.TaskCount
             ' Per-type buttons are updated only while the Tasks band is the selected main menu
             ' item. Otherwise only TaskCnt is stored.
-            If ConsoleViewModel.CurrentSelectedMainMenuItem IsNot Nothing AndAlso ConsoleViewModel.CurrentSelectedMainMenuItem.ItemKey = "Tasks_Band" Then
-                Dim TBI2 = (From X In ConsoleViewModel.CurrentMenuSubItems Where X.ToolBarItemKey = TaskType.Id).FirstOrDefault
+            If XperiosViewModel.ConsoleViewModel.CurrentSelectedMainMenuItem IsNot Nothing AndAlso XperiosViewModel.ConsoleViewModel.CurrentSelectedMainMenuItem.ItemKey = "Tasks_Band" Then
+                Dim TBI2 = (From X In XperiosViewModel.ConsoleViewModel.CurrentMenuSubItems Where X.ToolBarItemKey = TaskType.Id).FirstOrDefault
                 If TBI2 IsNot Nothing Then
                     TBI2.ButtonCountInfo = VMC.TaskCount
                 End If

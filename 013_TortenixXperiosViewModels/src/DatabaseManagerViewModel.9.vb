@@ -25,11 +25,11 @@ Partial Public Class DatabaseManagerViewModel
         ' Sync waits in 5-second steps, with no limit, until other tasks finish.
         ' SyncInProgress is already set during the wait.
         Do While TasksAreRunning
-            ConsoleViewModel.CurrentProcess = "Waiting for Tasks to Complete"
+            XperiosViewModel.ConsoleViewModel.CurrentProcess = "Waiting for Tasks to Complete"
             Await Task.Delay(5000)
         Loop
 
-        ConsoleViewModel.CurrentProcess = "Sync Starting"
+        XperiosViewModel.ConsoleViewModel.CurrentProcess = "Sync Starting"
         Dim ServerReply As New ServerReplyContext
         Dim DatabaseCache As DatabaseCacheModel
         Try
@@ -37,7 +37,7 @@ Partial Public Class DatabaseManagerViewModel
                 ' A forced resync asks for every change since 1 Jan 2000; otherwise it asks
                 ' for changes since the last sync. The second argument is False only for
                 ' customer number 100001.
-                Dim RemoteDatabaseCacheReply As ServerObjectReplyContext(Of DatabaseCacheModel) = Await CacheProxy.GetCacheChangedListAsync(If(LocalDatabase.ForceResync = True, CDate("01-Jan-2000"), LastSyncDateTime), CurrentCustomerModel.CustomerNo <> 100001)
+                Dim RemoteDatabaseCacheReply As ServerObjectReplyContext(Of DatabaseCacheModel) = Await CacheProxy.GetCacheChangedListAsync(If(LocalDatabase.ForceResync = True, CDate("01-Jan-2000"), LastSyncDateTime), XperiosViewModel.CurrentCustomerModel.CustomerNo <> 100001)
                 If Not RemoteDatabaseCacheReply.Success Then
                     ServerReply = RemoteDatabaseCacheReply.ToServerReplyContext
                     ' GoTo out of the Using and Try still disposes the proxy and runs the
@@ -49,8 +49,8 @@ Partial Public Class DatabaseManagerViewModel
                 ' Rebuild path, taken when a resync is forced locally or the server reports
                 ' that a full sync is required.
                 If LocalDatabase.ForceResync OrElse RemoteDatabaseCacheReply.ReplyObject.FullSyncRequired Then
-                    If CurrentUserModel.ContactModel.ZendevioContactID.HasValue Then
-                        ServerReply = LocalDatabase.GetPIN(CurrentUserModel.ContactModel.ZendevioContactID.Value)
+                    If XperiosViewModel.CurrentUserModel.ContactModel.ZendevioContactID.HasValue Then
+                        ServerReply = LocalDatabase.GetPIN(XperiosViewModel.CurrentUserModel.ContactModel.ZendevioContactID.Value)
                         If ServerReply.Success Then
                             Dim CurrentPIN As String = ServerReply.ResultInformation
                         End If
@@ -65,17 +65,17 @@ Partial Public Class DatabaseManagerViewModel
                     Sub(ByVal Value As Integer)
 
                     End Sub
-                    ConsoleViewModel.ShowSyncDownloadProgress = True
-                    ConsoleViewModel.DatabaseIsOpen = False
-                    Dim ResultCache As ServerObjectReplyContext(Of Boolean) = Await LocalDatabase.OpenLocalDatabase(CustomerNo, True, ResetCacheCallback)
-                    ConsoleViewModel.ShowSyncDownloadProgress = False
+                    XperiosViewModel.ConsoleViewModel.ShowSyncDownloadProgress = True
+                    XperiosViewModel.ConsoleViewModel.DatabaseIsOpen = False
+                    Dim ResultCache As ServerObjectReplyContext(Of Boolean) = Await LocalDatabase.OpenLocalDatabase(ProxyHelper.CustomerNo, True, ResetCacheCallback)
+                    XperiosViewModel.ConsoleViewModel.ShowSyncDownloadProgress = False
                     ' This failure returns directly and skips FinishProcess, so no sync time
                     ' is saved and no session upload happens. DatabaseIsOpen stays False, and
                     ' SyncInProgress has to be cleared here.
                     If Not ResultCache.Success Then
                         DisplayMessage("Reset data cache", $"Process cannot be started at this time due to the following issue - {ResultCache.ErrorContext.Message}")
                         LocalDatabase.SyncInProgress = False
-                        ConsoleViewModel.CurrentProcess = XperiosLanguage.GetLanguageString("Uptodate_Label", "All data is NOT up to date")
+                        XperiosViewModel.ConsoleViewModel.CurrentProcess = XperiosLanguage.GetLanguageString("Uptodate_Label", "All data is NOT up to date")
                         Return New ServerReplyContext
                     End If
 
@@ -87,7 +87,7 @@ Partial Public Class DatabaseManagerViewModel
                             Return TmpDateServerReply.ToServerReplyContext
                         End If
                         LastSyncDateTime = TmpDateServerReply.ReplyObject
-                        Dim Response As ServerObjectReplyContext(Of DatabaseCacheModel) = Await CacheProxy.GetCacheChangedListAsync(LastSyncDateTime, CurrentCustomerModel.CustomerNo <> 100001)
+                        Dim Response As ServerObjectReplyContext(Of DatabaseCacheModel) = Await CacheProxy.GetCacheChangedListAsync(LastSyncDateTime, XperiosViewModel.CurrentCustomerModel.CustomerNo <> 100001)
                         If Not Response.Success Then
                             ServerReply = Response.ToServerReplyContext
                             GoTo FinishProcess
@@ -107,7 +107,7 @@ Partial Public Class DatabaseManagerViewModel
                         FirstRun = True
                     End If
 
-                    ConsoleViewModel.DatabaseIsOpen = True
+                    XperiosViewModel.ConsoleViewModel.DatabaseIsOpen = True
                 Else
                     For Each CacheEntry As DatabaseCacheModel.CacheListItem In DatabaseCache.CacheList
                         CacheEntry.LastSync = LastSyncDateTime
@@ -124,8 +124,8 @@ Partial Public Class DatabaseManagerViewModel
                         Dim ValidateTypeReply As ServerObjectReplyContext(Of Boolean) = ValidateTable(DatabaseTable.TableName, False)
 
                         If Not ValidateTypeReply.Success Then
-                            ConsoleViewModel.AddNotification(TortenixCoreEnums.NotificationTypeEnum.Error_Notification, $"{DatabaseTable.TableName} - {ValidateTypeReply.ErrorContext.Message}", "", Nothing)
-                            Await LogErrorAsync(ValidateTypeReply.ErrorContext)
+                            XperiosViewModel.ConsoleViewModel.AddNotification(TortenixCoreEnums.NotificationTypeEnum.Error_Notification, $"{DatabaseTable.TableName} - {ValidateTypeReply.ErrorContext.Message}", "", Nothing)
+                            Await XperiosViewModel.LogErrorAsync(ValidateTypeReply.ErrorContext)
                             ServerReply = ValidateTypeReply.ToServerReplyContext
                             GoTo FinishProcess
                         End If
@@ -134,8 +134,8 @@ Partial Public Class DatabaseManagerViewModel
                             Dim ValidateMasterReply As ServerObjectReplyContext(Of Boolean) = ValidateTable(DatabaseTable.TableName, True)
 
                             If Not ValidateMasterReply.Success Then
-                                ConsoleViewModel.AddNotification(TortenixCoreEnums.NotificationTypeEnum.Error_Notification, $"{DatabaseTable.TableName} - {ValidateMasterReply.ErrorContext.Message}", "", Nothing)
-                                Await LogErrorAsync(ValidateMasterReply.ErrorContext)
+                                XperiosViewModel.ConsoleViewModel.AddNotification(TortenixCoreEnums.NotificationTypeEnum.Error_Notification, $"{DatabaseTable.TableName} - {ValidateMasterReply.ErrorContext.Message}", "", Nothing)
+                                Await XperiosViewModel.LogErrorAsync(ValidateMasterReply.ErrorContext)
                                 ServerReply = ValidateMasterReply.ToServerReplyContext
                                 GoTo FinishProcess
                             End If
@@ -156,8 +156,8 @@ Partial Public Class DatabaseManagerViewModel
                         Dim ValidateTypeReply As ServerObjectReplyContext(Of Boolean) = ValidateTable(DatabaseTable.TableName, False)
 
                         If Not ValidateTypeReply.Success Then
-                            ConsoleViewModel.AddNotification(TortenixCoreEnums.NotificationTypeEnum.Error_Notification, ValidateTypeReply.ErrorContext.Message, "", Nothing)
-                            Await LogErrorAsync(ValidateTypeReply.ErrorContext)
+                            XperiosViewModel.ConsoleViewModel.AddNotification(TortenixCoreEnums.NotificationTypeEnum.Error_Notification, ValidateTypeReply.ErrorContext.Message, "", Nothing)
+                            Await XperiosViewModel.LogErrorAsync(ValidateTypeReply.ErrorContext)
                             ServerReply = ValidateTypeReply.ToServerReplyContext
                             GoTo FinishProcess
                         End If
@@ -175,12 +175,12 @@ Partial Public Class DatabaseManagerViewModel
 
                             ' Master copies are checked only for shared tables, and only when
                             ' the current customer is not the master database.
-                            If DatabaseTable.SharedTable AndAlso Not CurrentCustomerModel.IsMasterDatabase Then
+                            If DatabaseTable.SharedTable AndAlso Not XperiosViewModel.CurrentCustomerModel.IsMasterDatabase Then
                                 Dim ValidateMasterReply As ServerObjectReplyContext(Of Boolean) = ValidateTable(DatabaseTable.TableName, True)
 
                                 If Not ValidateMasterReply.Success Then
-                                    ConsoleViewModel.AddNotification(TortenixCoreEnums.NotificationTypeEnum.Error_Notification, $"{DatabaseTable.TableName} - {ValidateMasterReply.ErrorContext.Message}", "", Nothing)
-                                    Await LogErrorAsync(ValidateMasterReply.ErrorContext)
+                                    XperiosViewModel.ConsoleViewModel.AddNotification(TortenixCoreEnums.NotificationTypeEnum.Error_Notification, $"{DatabaseTable.TableName} - {ValidateMasterReply.ErrorContext.Message}", "", Nothing)
+                                    Await XperiosViewModel.LogErrorAsync(ValidateMasterReply.ErrorContext)
                                     ServerReply = ValidateMasterReply.ToServerReplyContext
                                     GoTo FinishProcess
                                 End If
@@ -205,10 +205,10 @@ Partial Public Class DatabaseManagerViewModel
                 End If
 
                 If FirstRun Then
-                    ConsoleViewModel.ShowInformationPanel = True
-                    ConsoleViewModel.FluidProgressBarVisible = True
-                    ConsoleViewModel.InformationMessage = "Synchronising Data"
-                    ConsoleViewModel.ShowSyncProgress = True
+                    XperiosViewModel.ConsoleViewModel.ShowInformationPanel = True
+                    XperiosViewModel.ConsoleViewModel.FluidProgressBarVisible = True
+                    XperiosViewModel.ConsoleViewModel.InformationMessage = "Synchronising Data"
+                    XperiosViewModel.ConsoleViewModel.ShowSyncProgress = True
                 End If
 
                 Dim ThreadPoolCallback As New WaitCallback(AddressOf UpdateThreadPoolCallbackAsync)
@@ -220,8 +220,8 @@ Partial Public Class DatabaseManagerViewModel
                     ' Only entries with a LastChanged value appear in the progress list, and
                     ' only while the information panel is shown.
                     If NewEntry.LastChanged <> Date.MinValue Then
-                        If ConsoleViewModel.ShowInformationPanel AndAlso ConsoleViewModel.SyncTableList IsNot Nothing Then
-                            ConsoleViewModel.SyncTableList.Add(New SyncProgressViewModel With {.TableName = NewEntry.ResolvedTableName, .Msg = $"Synchronising {NewEntry.TableName}", .Complete = False})
+                        If XperiosViewModel.ConsoleViewModel.ShowInformationPanel AndAlso XperiosViewModel.ConsoleViewModel.SyncTableList IsNot Nothing Then
+                            XperiosViewModel.ConsoleViewModel.SyncTableList.Add(New SyncProgressViewModel With {.TableName = NewEntry.ResolvedTableName, .Msg = $"Synchronising {NewEntry.TableName}", .Complete = False})
 
                         End If
                     End If
@@ -238,7 +238,7 @@ Partial Public Class DatabaseManagerViewModel
                     End If
 
                     If CacheEntry.LastSync <> Date.MinValue Then
-                        ConsoleViewModel.CurrentProcess = $"Synchronising {CacheEntry.TableName}"
+                        XperiosViewModel.ConsoleViewModel.CurrentProcess = $"Synchronising {CacheEntry.TableName}"
                         IncreaseThreadCnt()
                         ThreadPool.QueueUserWorkItem(ThreadPoolCallback, New Object() {CacheEntry})
                     Else
@@ -266,7 +266,7 @@ Partial Public Class DatabaseManagerViewModel
                     SyncUpdateQueue.CompleteAdding()
                 End If
 
-                ConsoleViewModel.CurrentProcess = $"Synchronising - Delete Removed Records"
+                XperiosViewModel.ConsoleViewModel.CurrentProcess = $"Synchronising - Delete Removed Records"
                 Dim Cnt As Integer = 0
                 For Each DeleteItem As DatabaseCacheModel.CacheDelete In DatabaseCache.DeleteList
                     If LocalDatabase.ForceResync Then
@@ -282,9 +282,9 @@ Partial Public Class DatabaseManagerViewModel
                     ' division by zero.
                     Dim Perc As Double = Cnt / DatabaseCache.DeleteList.Count * 100
                     If Perc = CInt(Perc) Then
-                        ConsoleViewModel.CurrentProcess = $"Synchronising - Delete Removed Records {String.Format("{0}%", Perc)}"
-                        If ConsoleViewModel.ShowInformationPanel Then
-                            ConsoleViewModel.InformationMessage = $"Synchronising - Delete Removed Records {String.Format("{0}%", Perc)}"
+                        XperiosViewModel.ConsoleViewModel.CurrentProcess = $"Synchronising - Delete Removed Records {String.Format("{0}%", Perc)}"
+                        If XperiosViewModel.ConsoleViewModel.ShowInformationPanel Then
+                            XperiosViewModel.ConsoleViewModel.InformationMessage = $"Synchronising - Delete Removed Records {String.Format("{0}%", Perc)}"
                         End If
                     End If
 
@@ -292,7 +292,7 @@ Partial Public Class DatabaseManagerViewModel
                     Try
                         Dim DeleteResult As ServerReplyContext = Await SyncDatabaseDeleteAsync(DeleteItem.TableName, DeleteItem.RecordID, DeleteItem.UseMasterDatabase)
                         If Not DeleteResult.Success Then
-                            Await LogErrorAsync(DeleteResult.ErrorContext)
+                            Await XperiosViewModel.LogErrorAsync(DeleteResult.ErrorContext)
                             Exit For
                         End If
 
@@ -308,9 +308,9 @@ Partial Public Class DatabaseManagerViewModel
                 ' run asks for changes from the same point.
                 If ServerReply.Success Then LastSyncDateTime = DatabaseCache.LastSyncDateTime
 
-                ConsoleViewModel.ShowMenuItems = True
+                XperiosViewModel.ConsoleViewModel.ShowMenuItems = True
             End Using
-            ConsoleViewModel.CurrentProcess = XperiosLanguage.GetLanguageString("Uptodate_Label", "All data is up to date")
+            XperiosViewModel.ConsoleViewModel.CurrentProcess = XperiosLanguage.GetLanguageString("Uptodate_Label", "All data is up to date")
 
         Catch ex As Exception
             ServerReply.SetError("Sync", ex, "PerformSyncAsync", "")
@@ -318,9 +318,9 @@ Partial Public Class DatabaseManagerViewModel
             ' Runs on every exit from the Try, including GoTo and Return, so the first-run
             ' panels are always hidden.
             If FirstRun Then
-                ConsoleViewModel.ShowInformationPanel = False
-                ConsoleViewModel.FluidProgressBarVisible = False
-                ConsoleViewModel.ShowSyncProgress = False
+                XperiosViewModel.ConsoleViewModel.ShowInformationPanel = False
+                XperiosViewModel.ConsoleViewModel.FluidProgressBarVisible = False
+                XperiosViewModel.ConsoleViewModel.ShowSyncProgress = False
             End If
 
             SyncSW.Stop()
@@ -343,11 +343,11 @@ FinishProcess:
                 Sub(ByVal Value As Integer)
                     ConsoleViewModel.InitialTableSyncComplete()
                 End Sub
-            ConsoleViewModel.DatabaseIsOpen = False
+            XperiosViewModel.ConsoleViewModel.DatabaseIsOpen = False
             Await LocalDatabase.CloseConnections
-            ServerReply = Await LocalDatabase.UploadSyncDatabaseAsync(CurrentCustomerModel.CustomerNo, ZendevioContactViewModel.ZendevioID, SyncCallback)
-            ConsoleViewModel.ShowSyncUploadProgress = False
-            ConsoleViewModel.DatabaseIsOpen = True
+            ServerReply = Await LocalDatabase.UploadSyncDatabaseAsync(XperiosViewModel.CurrentCustomerModel.CustomerNo, ZendevioContactViewModel.ZendevioID, SyncCallback)
+            XperiosViewModel.ConsoleViewModel.ShowSyncUploadProgress = False
+            XperiosViewModel.ConsoleViewModel.DatabaseIsOpen = True
         End If
 
         LocalDatabase.SyncInProgress = False
@@ -355,7 +355,7 @@ FinishProcess:
         ' The initial-sync notification is raised once, for a database flagged as new.
         If LocalDatabase.IsNewDatabase Then
             LocalDatabase.IsNewDatabase = False
-            Await ConsoleViewModel.InitialTableSyncCompleteAsync
+            Await XperiosViewModel.ConsoleViewModel.InitialTableSyncCompleteAsync
         End If
         Return ServerReply
 

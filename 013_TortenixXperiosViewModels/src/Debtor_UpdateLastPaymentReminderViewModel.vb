@@ -2,7 +2,7 @@ Option Explicit On
 Option Strict On
 
 Partial Public Class Debtor_UpdateLastPaymentReminderViewModel
-    Inherits Core.ViewModels.ListItemBaseViewModel
+    Inherits ListItemBaseViewModel
 #Region " Parent Properties"
 
     ''' <summary>
@@ -89,12 +89,12 @@ Partial Public Class Debtor_UpdateLastPaymentReminderViewModel
     Public ReadOnly Property LinesUpdated_Visible() As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("LinesUpdated")
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.HideComponent
+                Case TortenixCoreEnums.CheckVisibilityEnum.HideComponent
                     Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.ShowComponent
+                Case TortenixCoreEnums.CheckVisibilityEnum.ShowComponent
                     Return True
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.AutoDisplay
-                    If Me.ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.SelectView Then
+                Case TortenixCoreEnums.CheckVisibilityEnum.AutoDisplay
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.SelectView Then
                         ' Comparing an Integer with Nothing tests for 0, so a zero count is hidden
                         ' in SelectView. Other view modes always show it.
                         If Me.LinesUpdated = Nothing Then
@@ -129,7 +129,7 @@ Partial Public Class Debtor_UpdateLastPaymentReminderViewModel
     ''' <summary>
     ''' Return Parent updateable VM as Core Interface
     ''' </summary>
-    Public ReadOnly Property ParentUpdateableViewModel As Core.ViewModels.IUpdateableViewModel
+    Public ReadOnly Property ParentUpdateableViewModel As IUpdateableViewModel
         Get
             ' This gives Nothing when there is no parent collection, for example in design mode.
             If Me.ParentCollection Is Nothing Then Return Nothing
@@ -141,7 +141,7 @@ Partial Public Class Debtor_UpdateLastPaymentReminderViewModel
     ''' <summary>
     ''' Return Container Viewmodel Interface
     ''' </summary>
-    Public ReadOnly Property ParentContainerViewModel As Core.ViewModels.IContainerViewModel
+    Public ReadOnly Property ParentContainerViewModel As IContainerViewModel
         Get
             If Me.ParentCollection Is Nothing Then Return Nothing
             Return Me.ParentCollection.ParentContainerViewModel

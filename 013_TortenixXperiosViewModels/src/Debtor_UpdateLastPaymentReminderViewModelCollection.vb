@@ -2,7 +2,7 @@ Option Explicit On
 Option Strict On
 
 Partial Public Class Debtor_UpdateLastPaymentReminderViewModelCollection
-    Inherits Core.ViewModels.ListBaseViewModelCollection(Of Debtor_UpdateLastPaymentReminderViewModel)
+    Inherits ListBaseViewModelCollection(Of Debtor_UpdateLastPaymentReminderViewModel)
 #Region " Constructors"
     Public Sub New()
     End Sub
@@ -11,7 +11,7 @@ Partial Public Class Debtor_UpdateLastPaymentReminderViewModelCollection
     ''' <summary>
     ''' Create new instance of Debtor_UpdateLastPaymentReminder view
     ''' </summary>
-    Public Sub New(ByVal ParentContainerViewModel As Core.ViewModels.IContainerViewModel)
+    Public Sub New(ByVal ParentContainerViewModel As IContainerViewModel)
         'setup parent and container
         Me.ParentUpdateableViewModel = Nothing
         Me.ParentViewModel = Nothing
@@ -24,9 +24,9 @@ Partial Public Class Debtor_UpdateLastPaymentReminderViewModelCollection
     ''' <summary>
     ''' Create new instance of Debtor_UpdateLastPaymentReminder view
     ''' </summary>
-    Public Sub New(ByVal ParentUpdateableViewModel As Core.ViewModels.IUpdateableViewModel,
-                   ByVal ParentContainerViewModel As Core.ViewModels.IContainerViewModel,
-                   Optional ByVal ParentViewModel As Core.ViewModels.IUpdateableViewModel = Nothing)
+    Public Sub New(ByVal ParentUpdateableViewModel As IUpdateableViewModel,
+                   ByVal ParentContainerViewModel As IContainerViewModel,
+                   Optional ByVal ParentViewModel As IUpdateableViewModel = Nothing)
         Me.ParentUpdateableViewModel = ParentUpdateableViewModel
         If ParentViewModel Is Nothing Then
             ' With no separate parent given, the updateable parent also serves as ParentViewModel.

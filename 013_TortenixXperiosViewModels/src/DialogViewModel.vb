@@ -25,6 +25,11 @@ Public MustInherit Class DialogViewModel
     Private m_AllowDrag As Boolean
     Private m_DropCommandCommand As Object
 
+    ''' <summary>
+    ''' The owning container, so the dialog can tell it to close.
+    ''' </summary>
+    Public Property ParentContainerViewModel As IContainerViewModel Implements IDialogViewModel.ParentContainerViewModel
+
     Public Property UseStandardMenuActions As Boolean Implements IDialogViewModel.UseStandardMenuActions
         Get
             Return Me.m_UseStandardMenuActions

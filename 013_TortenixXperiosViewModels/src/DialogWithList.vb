@@ -8,6 +8,10 @@ Public MustInherit Class DialogWithList
         MyBase.New()
     End Sub
 
+    Public Property ParentUpdateableViewModel As IUpdateableViewModel Implements IDialogWithList.ParentUpdateableViewModel
+
+    Public Property ParentContainerViewModel As IContainerViewModel Implements IDialogWithList.ParentContainerViewModel
+
     Private m_ViewMode As TortenixCoreEnums.ViewModeEnum
     Public Overrides Property ViewMode() As TortenixCoreEnums.ViewModeEnum
         Get

@@ -2,7 +2,7 @@ Option Explicit On
 Option Strict On
 
 Partial Public Class Diary_FindMessageRecipientsForPupilsViewModelCollection
-    Inherits Core.ViewModels.ListBaseViewModelCollection(Of Diary_FindMessageRecipientsForPupilsViewModel)
+    Inherits ListBaseViewModelCollection(Of Diary_FindMessageRecipientsForPupilsViewModel)
 #Region " Constructors"
     Public Sub New()
     End Sub
@@ -11,7 +11,7 @@ Partial Public Class Diary_FindMessageRecipientsForPupilsViewModelCollection
     ''' <summary>
     ''' Create new instance of Diary_FindMessageRecipientsForPupils view
     ''' </summary>
-    Public Sub New(ByVal ParentContainerViewModel As Core.ViewModels.IContainerViewModel)
+    Public Sub New(ByVal ParentContainerViewModel As IContainerViewModel)
         'setup parent and container
         Me.ParentUpdateableViewModel = Nothing
         Me.ParentViewModel = Nothing
@@ -24,9 +24,9 @@ Partial Public Class Diary_FindMessageRecipientsForPupilsViewModelCollection
     ''' <summary>
     ''' Create new instance of Diary_FindMessageRecipientsForPupils view
     ''' </summary>
-    Public Sub New(ByVal ParentUpdateableViewModel As Core.ViewModels.IUpdateableViewModel,
-                   ByVal ParentContainerViewModel As Core.ViewModels.IContainerViewModel,
-                   Optional ByVal ParentViewModel As Core.ViewModels.IUpdateableViewModel = Nothing)
+    Public Sub New(ByVal ParentUpdateableViewModel As IUpdateableViewModel,
+                   ByVal ParentContainerViewModel As IContainerViewModel,
+                   Optional ByVal ParentViewModel As IUpdateableViewModel = Nothing)
         Me.ParentUpdateableViewModel = ParentUpdateableViewModel
         If ParentViewModel Is Nothing Then
             ' When no separate parent is supplied, the updateable parent is used as

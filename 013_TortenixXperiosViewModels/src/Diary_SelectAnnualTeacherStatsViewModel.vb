@@ -10,7 +10,7 @@ Imports Tortenix.Xperios.Shared.ViewModels
 ''' switch.
 ''' </summary>
 Public Class Diary_SelectAnnualTeacherStatsViewModel
-    Inherits Core.ViewModels.ListItemBaseViewModel
+    Inherits ListItemBaseViewModel
 
     Public ReadOnly Property ParentCollection As Diary_SelectAnnualTeacherStatsViewModelCollection
         Get

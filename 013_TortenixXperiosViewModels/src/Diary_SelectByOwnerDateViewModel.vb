@@ -5,7 +5,7 @@
 ''' the old value through PropertyModified.
 ''' </summary>
 Public Class Diary_SelectByOwnerDateViewModel
-    Inherits Tortenix.Xperios.ViewModels.ListItemBaseViewModel
+    Inherits ListItemBaseViewModel
 #Region "Standard Properties"
 #End Region
 #Region "Model Link and Properties"

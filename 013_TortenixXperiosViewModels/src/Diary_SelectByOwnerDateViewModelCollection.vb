@@ -6,7 +6,7 @@ Imports Tortenix.Xperios.Core
 ''' one is set, and otherwise falls back to the language string.
 ''' </summary>
 Public Class Diary_SelectByOwnerDateViewModelCollection
-    Inherits ViewModels.Core.ListBaseViewModelCollection(Of Diary_SelectByOwnerDateViewModel)
+    Inherits ListBaseViewModelCollection(Of Diary_SelectByOwnerDateViewModel)
 
 #Region "Generated Code"
 

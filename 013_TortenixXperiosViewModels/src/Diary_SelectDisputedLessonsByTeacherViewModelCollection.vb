@@ -7,7 +7,7 @@ Public Class Diary_SelectDisputedLessonsByTeacherViewModelCollection
     Public Sub New()
 
     End Sub
-    Public Sub New(ParentContainerViewModel As Core.ViewModels.IContainerViewModel)
+    Public Sub New(ParentContainerViewModel As IContainerViewModel)
         Me.ParentUpdateableViewModel = Nothing
         Me.ParentViewModel = Nothing
         MyBase.IsDependancyViewModel = False

@@ -10,7 +10,7 @@ Imports Tortenix.Core.ViewModels.TortenixCoreEnums
 ''' its parent collection.
 ''' </summary>
 Public Class Diary_SelectLatestDataByTuitionApplicantViewModel
-    Inherits Core.ViewModels.ListItemBaseViewModel
+    Inherits ListItemBaseViewModel
 
     ''' <value>The parent collection.</value>
     Public Shadows ReadOnly Property ParentCollection As Diary_SelectLatestDataByTuitionApplicantViewModelCollection
@@ -75,7 +75,7 @@ Public Class Diary_SelectLatestDataByTuitionApplicantViewModel
         Get
             Dim userLabel = ""
             If Not UserGetLabelDsc(NameOf(Duration), userLabel) Then
-                userLabel = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString(NameOf(Duration), "Duration")
+                userLabel = Xperios.ViewModels.XperiosLanguage.GetLanguageString(NameOf(Duration), "Duration")
             End If
             Return userLabel
         End Get
@@ -165,7 +165,7 @@ Public Class Diary_SelectLatestDataByTuitionApplicantViewModel
             ' The language lookup runs only when UserGetLabelDsc reports no user label. "First
             ' Name" is passed as the text for that lookup.
             If Not UserGetLabelDsc(NameOf(FirstName), userLabel) Then
-                userLabel = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString(NameOf(FirstName), "First Name")
+                userLabel = Xperios.ViewModels.XperiosLanguage.GetLanguageString(NameOf(FirstName), "First Name")
             End If
             Return userLabel
         End Get
@@ -241,7 +241,7 @@ Public Class Diary_SelectLatestDataByTuitionApplicantViewModel
         Get
             Dim userLabel = ""
             If Not UserGetLabelDsc(NameOf(LastName), userLabel) Then
-                userLabel = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString(NameOf(LastName), "Last Name")
+                userLabel = Xperios.ViewModels.XperiosLanguage.GetLanguageString(NameOf(LastName), "Last Name")
             End If
             Return userLabel
         End Get
@@ -314,7 +314,7 @@ Public Class Diary_SelectLatestDataByTuitionApplicantViewModel
         Get
             Dim userLabel = ""
             If Not UserGetLabelDsc(NameOf(Owner), userLabel) Then
-                userLabel = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString(NameOf(Owner), "Owner")
+                userLabel = Xperios.ViewModels.XperiosLanguage.GetLanguageString(NameOf(Owner), "Owner")
             End If
             Return userLabel
         End Get
@@ -389,7 +389,7 @@ Public Class Diary_SelectLatestDataByTuitionApplicantViewModel
         Get
             Dim userLabel = ""
             If Not UserGetLabelDsc(NameOf(PupilFirstName), userLabel) Then
-                userLabel = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString(NameOf(PupilFirstName), "Pupil First Name")
+                userLabel = Xperios.ViewModels.XperiosLanguage.GetLanguageString(NameOf(PupilFirstName), "Pupil First Name")
             End If
             Return userLabel
         End Get
@@ -466,7 +466,7 @@ Public Class Diary_SelectLatestDataByTuitionApplicantViewModel
         Get
             Dim userLabel = ""
             If Not UserGetLabelDsc(NameOf(PupilLastName), userLabel) Then
-                userLabel = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString(NameOf(PupilLastName), "Pupil Last Name")
+                userLabel = Xperios.ViewModels.XperiosLanguage.GetLanguageString(NameOf(PupilLastName), "Pupil Last Name")
             End If
             Return userLabel
         End Get
@@ -557,7 +557,7 @@ Public Class Diary_SelectLatestDataByTuitionApplicantViewModel
         Get
             Dim userLabel = ""
             If Not UserGetLabelDsc(NameOf(StartDateTime), userLabel) Then
-                userLabel = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString(NameOf(StartDateTime), "Start Date Time")
+                userLabel = Xperios.ViewModels.XperiosLanguage.GetLanguageString(NameOf(StartDateTime), "Start Date Time")
             End If
             Return userLabel
         End Get

@@ -1402,7 +1402,7 @@ Public Class Diary_SelectOneToOneSummaryViewModel
 
 #Region "Parent Properties"
 
-    Public ReadOnly Property ParentUpdateableViewModel As Core.ViewModels.IUpdateableViewModel
+    Public ReadOnly Property ParentUpdateableViewModel As IUpdateableViewModel
         Get
             ' This guard keeps design-mode and unparented rows from dereferencing a missing list;
             ' those rows get Nothing.
@@ -1411,7 +1411,7 @@ Public Class Diary_SelectOneToOneSummaryViewModel
         End Get
     End Property
 
-    Public ReadOnly Property ParentContainerViewModel As Core.ViewModels.IContainerViewModel
+    Public ReadOnly Property ParentContainerViewModel As IContainerViewModel
         Get
             ' This guard keeps design-mode and unparented rows from dereferencing a missing list;
             ' those rows get Nothing.

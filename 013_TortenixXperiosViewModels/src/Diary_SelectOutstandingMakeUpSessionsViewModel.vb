@@ -813,7 +813,7 @@ Public Class Diary_SelectOutstandingMakeUpSessionsViewModel
         End Get
     End Property
 
-    Public ReadOnly Property ParentUpdateableViewModel As Core.ViewModels.IUpdateableViewModel
+    Public ReadOnly Property ParentUpdateableViewModel As IUpdateableViewModel
         Get
             ' A row with no collection, as in design mode, has no parent view models, so this
             ' returns Nothing without touching the collection.
@@ -823,7 +823,7 @@ Public Class Diary_SelectOutstandingMakeUpSessionsViewModel
     End Property
 
 
-    Public ReadOnly Property ParentContainerViewModel As Core.ViewModels.IContainerViewModel
+    Public ReadOnly Property ParentContainerViewModel As IContainerViewModel
         Get
             ' Nothing is returned when the row has no collection, for the same reason as
             ' ParentUpdateableViewModel.

@@ -1,5 +1,5 @@
 Public Class Diary_SelectOutstandingMakeUpSessionsViewModelCollection
-  Inherits Core.ViewModels.ListBaseViewModelCollection(Of Diary_SelectOutstandingMakeUpSessionsViewModel)
+  Inherits ListBaseViewModelCollection(Of Diary_SelectOutstandingMakeUpSessionsViewModel)
 
 #Region " New () "
 
@@ -15,7 +15,7 @@ Public Class Diary_SelectOutstandingMakeUpSessionsViewModelCollection
   ''' <summary>
   ''' New () - Top level dataContext viewmodel
   ''' </summary>
-  Public Sub New(ByVal ParentContainerViewModel As Core.ViewModels.IContainerViewModel)
+  Public Sub New(ByVal ParentContainerViewModel As IContainerViewModel)
 
     MyBase.New()
 
@@ -33,7 +33,7 @@ Public Class Diary_SelectOutstandingMakeUpSessionsViewModelCollection
   ''' <summary>
   ''' New () - Dependancy ViewModel
   ''' </summary>
-  Public Sub New(ByVal ParentUpdateableViewModel As Core.ViewModels.IUpdateableViewModel, ByVal ParentContainerViewModel As Core.ViewModels.IContainerViewModel, Optional ByVal ParentViewModel As Core.ViewModels.IUpdateableViewModel = Nothing)
+  Public Sub New(ByVal ParentUpdateableViewModel As IUpdateableViewModel, ByVal ParentContainerViewModel As IContainerViewModel, Optional ByVal ParentViewModel As IUpdateableViewModel = Nothing)
 
     MyBase.New()
 

@@ -19,7 +19,7 @@ Public Class Diary_SelectOutstandingRegisterByTeacherViewModelCollection
         'Do nothing
     End Sub
 
-    Public Sub New(ByVal ParentContainerViewModel As Core.ViewModels.IContainerViewModel)
+    Public Sub New(ByVal ParentContainerViewModel As IContainerViewModel)
 
         ' This overload has no updateable parent, so both parent links are cleared and the
         ' collection is marked as not a dependency.
@@ -32,7 +32,7 @@ Public Class Diary_SelectOutstandingRegisterByTeacherViewModelCollection
         DefineMenuToolBar()
 
     End Sub
-    Public Sub New(ByVal ParentUpdateableViewModel As Core.ViewModels.IUpdateableViewModel, ByVal ParentContainerViewModel As Core.ViewModels.IContainerViewModel, Optional ByVal ParentViewModel As Core.ViewModels.IUpdateableViewModel = Nothing)
+    Public Sub New(ByVal ParentUpdateableViewModel As IUpdateableViewModel, ByVal ParentContainerViewModel As IContainerViewModel, Optional ByVal ParentViewModel As IUpdateableViewModel = Nothing)
 
         Me.ParentUpdateableViewModel = ParentUpdateableViewModel
         If ParentViewModel Is Nothing Then

@@ -135,7 +135,7 @@ Public Class Diary_SelectOutstandingTaskResultsByTeacherViewModel
 		Get
 			Dim s As String = ""
 			If UserGetLabelDsc("ContactID", s) = False Then
-				Return Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ContactID", "Contact ID")
+				Return Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("ContactID", "Contact ID")
 			End If
 			Return s
 		End Get
@@ -198,7 +198,7 @@ Public Class Diary_SelectOutstandingTaskResultsByTeacherViewModel
 		Get
 			Dim s As String = ""
 			If UserGetLabelDsc("DiaryID", s) = False Then
-				Return Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("DiaryID", "Diary ID")
+				Return Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("DiaryID", "Diary ID")
 			End If
 			Return s
 		End Get
@@ -260,7 +260,7 @@ Public Class Diary_SelectOutstandingTaskResultsByTeacherViewModel
 		Get
 			Dim s As String = ""
 			If UserGetLabelDsc("SessionNo", s) = False Then
-				Return Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("SessionNo", "Session No")
+				Return Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("SessionNo", "Session No")
 			End If
 			Return s
 		End Get
@@ -349,7 +349,7 @@ Public Class Diary_SelectOutstandingTaskResultsByTeacherViewModel
 		Get
 			Dim s As String = ""
 			If UserGetLabelDsc("StartDateTime", s) = False Then
-				Return Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("StartDateTime", "Start Date Time")
+				Return Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("StartDateTime", "Start Date Time")
 			End If
 			Return s
 		End Get
@@ -437,7 +437,7 @@ Public Class Diary_SelectOutstandingTaskResultsByTeacherViewModel
 		Get
 			Dim s As String = ""
 			If UserGetLabelDsc("Subject", s) = False Then
-				Return Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("Subject", "Subject")
+				Return Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("Subject", "Subject")
 			End If
 			Return s
 		End Get

@@ -73,7 +73,7 @@ Partial Public Class Diary_SelectStatsByActivityPlanYearViewModel
          ' A user-defined label wins. Otherwise the translated string is used, with the English
          ' text as its default.
          If UserGetLabelDsc("ActualAttendance", LabelValue) = False Then
-            LabelValue = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ActualAttendance", "Actual Attendance")
+            LabelValue = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("ActualAttendance", "Actual Attendance")
          End If
          Return LabelValue
       End Get
@@ -182,7 +182,7 @@ Partial Public Class Diary_SelectStatsByActivityPlanYearViewModel
       Get
          Dim LabelValue As String = ""
          If UserGetLabelDsc("DeliveredSessionCount", LabelValue) = False Then
-            LabelValue = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("DeliveredSessionCount", "Delivered Session Count")
+            LabelValue = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("DeliveredSessionCount", "Delivered Session Count")
          End If
          Return LabelValue
       End Get
@@ -280,7 +280,7 @@ Partial Public Class Diary_SelectStatsByActivityPlanYearViewModel
       Get
          Dim LabelValue As String = ""
          If UserGetLabelDsc("ExpectedAttendance", LabelValue) = False Then
-            LabelValue = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ExpectedAttendance", "Expected Attendance")
+            LabelValue = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("ExpectedAttendance", "Expected Attendance")
          End If
          Return LabelValue
       End Get
@@ -378,7 +378,7 @@ Partial Public Class Diary_SelectStatsByActivityPlanYearViewModel
       Get
          Dim LabelValue As String = ""
          If UserGetLabelDsc("RemainingSessionCount", LabelValue) = False Then
-            LabelValue = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("RemainingSessionCount", "Remaining Session Count")
+            LabelValue = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("RemainingSessionCount", "Remaining Session Count")
          End If
          Return LabelValue
       End Get
@@ -476,7 +476,7 @@ Partial Public Class Diary_SelectStatsByActivityPlanYearViewModel
       Get
          Dim LabelValue As String = ""
          If UserGetLabelDsc("ScheduledSessionCount", LabelValue) = False Then
-            LabelValue = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ScheduledSessionCount", "Scheduled Session Count")
+            LabelValue = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("ScheduledSessionCount", "Scheduled Session Count")
          End If
          Return LabelValue
       End Get
@@ -574,7 +574,7 @@ Partial Public Class Diary_SelectStatsByActivityPlanYearViewModel
       Get
          Dim LabelValue As String = ""
          If UserGetLabelDsc("UndeliveredSessionCount", LabelValue) = False Then
-            LabelValue = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("UndeliveredSessionCount", "Undelivered Session Count")
+            LabelValue = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("UndeliveredSessionCount", "Undelivered Session Count")
          End If
          Return LabelValue
       End Get

@@ -10,7 +10,7 @@ Public Class Diary_SelectTaskResultsByActivityPlanYearAcademicYearTermViewModelC
     MyBase.New()
   End Sub
 
-  Public Sub New(ByVal ParentContainerViewModel As Core.ViewModels.IContainerViewModel)
+  Public Sub New(ByVal ParentContainerViewModel As IContainerViewModel)
     ' A collection built from only a container has no updateable parent and is not a dependency.
     Me.ParentUpdateableViewModel = Nothing
     Me.ParentViewModel = Nothing
@@ -19,9 +19,9 @@ Public Class Diary_SelectTaskResultsByActivityPlanYearAcademicYearTermViewModelC
     InitialiseViewModel()
     DefineMenuToolBar()
   End Sub
-  Public Sub New(ParentUpdateableViewModel As Core.ViewModels.IUpdateableViewModel,
-                 ParentContainerViewModel As Core.ViewModels.IContainerViewModel,
-                 Optional ByVal ParentViewModel As Core.ViewModels.IUpdateableViewModel = Nothing)
+  Public Sub New(ParentUpdateableViewModel As IUpdateableViewModel,
+                 ParentContainerViewModel As IContainerViewModel,
+                 Optional ByVal ParentViewModel As IUpdateableViewModel = Nothing)
     Me.ParentUpdateableViewModel = ParentUpdateableViewModel
     ' Without a separate parent, the updateable parent also serves as ParentViewModel.
     If ParentViewModel Is Nothing Then

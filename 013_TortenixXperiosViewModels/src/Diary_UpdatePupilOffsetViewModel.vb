@@ -104,7 +104,7 @@ Public Class Diary_UpdatePupilOffsetViewModel
     End Property
 #End Region
 
-    Public Overrides ReadOnly Property RootViewModel() As TortenixCoreInterfaces.IUpdateableViewModel
+    Public Overrides ReadOnly Property RootViewModel() As IUpdateableViewModel
         Get
             If ParentCollection Is Nothing Then Return Nothing
             Return ParentCollection.RootViewModel

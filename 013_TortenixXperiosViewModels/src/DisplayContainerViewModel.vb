@@ -22,6 +22,7 @@ Public Class DisplayContainerViewModel
 
     Public Property LKViewModelCollection As ILKBaseViewModelCollection Implements IContainerViewModel.LKViewModelCollection
     Public Property TaskViewModelCollection As ITaskViewModelCollection Implements IContainerViewModel.TaskViewModelCollection
+    Public Property DisplayPanelCollectionViewModel As DisplayPanelCollectionViewModel Implements IContainerViewModel.DisplayPanelCollectionViewModel
     ''' <summary>
     ''' Provide convenience access used by the XperiosView to control the visibility of the RC Card
     ''' </summary>
@@ -78,7 +79,7 @@ Public Class DisplayContainerViewModel
     ''' Defines the title of the Container Window
     ''' </summary>
 
-    Public ReadOnly Property Title As String Implements IContainerViewModel.Title
+    Public ReadOnly Property Title As String
         Get
             ' The record card test comes before the dialog test, so a view model implementing both
             ' takes its title from ItemTypeDsc. ChildViewModel must be set, because GetType is
@@ -101,7 +102,7 @@ Public Class DisplayContainerViewModel
     ''' <summary>
     ''' Defines the Window Icon of the Container Windown
     ''' </summary>
-    Public ReadOnly Property WindowIcon As String Implements IContainerViewModel.WindowIcon
+    Public ReadOnly Property WindowIcon As String
         Get
             ' Uses the same type order as Title, so the icon and the title always come from the
             ' same branch.
@@ -218,7 +219,7 @@ Public Class DisplayContainerViewModel
     End Sub
 
 
-    Public Sub SetMainPanel(View As IDisplayPanelChild, ViewModel As IUpdateableViewModel, MenuItemKey As String) Implements IContainerViewModel.SetMainPanel
+    Public Sub SetMainPanel(View As IDisplayPanelChild, ViewModel As IUpdateableViewModel, MenuItemKey As String)
         ' Clearing first ends the previous panel's session before the new panel starts one.
         Clear()
         View.SetDataContext(ViewModel)
@@ -227,7 +228,7 @@ Public Class DisplayContainerViewModel
         MainDisplayPanel.StartSession()
     End Sub
 
-    Public Sub SetMainPanelAsReport(View As Object, ViewModel As IReportBaseViewModel, MenuItemKey As String) Implements IContainerViewModel.SetMainPanelAsReport
+    Public Sub SetMainPanelAsReport(View As Object, ViewModel As IReportBaseViewModel, MenuItemKey As String)
         Clear()
         MainDisplayPanel = New DisplayPanelViewModel With {.View = View, .ReportViewModel = ViewModel, .MenuItemKey = MenuItemKey}
         ' A report panel leaves ViewModel unset, so no toolbar coordinator or panel back-reference
@@ -275,7 +276,7 @@ Public Class DisplayContainerViewModel
         Return True
     End Function
 
-    Public Async Function SelectRecordCardAsync() As Task(Of ServerReplyContext) Implements IContainerViewModel.SelectRecordCardAsync
+    Public Async Function SelectRecordCardAsync() As Task(Of ServerReplyContext)
         ' Returns without rebuilding when the shown record card already belongs to the current
         ' lookup row. This check reads CurrentLKModel.ID without a null check.
         If RecordCardViewModel IsNot Nothing AndAlso

@@ -2,7 +2,7 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.DataProxy
 Partial Public Class EventCategoryRelationshipViewModel
-    Inherits Tortenix.Xperios.Core.ListModifyItemBaseViewModel
+    Inherits ListModifyItemBaseViewModel
 
 #Region " ItemModel Properties "
 
@@ -308,7 +308,7 @@ Partial Public Class EventCategoryRelationshipViewModel
     ''' A detached item has no root. The root always comes from the owning collection, never
     ''' from ParentViewModel.
     ''' </summary>
-    Public Overrides ReadOnly Property RootViewModel() As Tortenix.Xperios.Core.IUpdateableViewModel
+    Public Overrides ReadOnly Property RootViewModel() As IUpdateableViewModel
         Get
             If ParentCollection Is Nothing Then
                 Return Nothing

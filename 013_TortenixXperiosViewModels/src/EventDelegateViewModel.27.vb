@@ -144,7 +144,7 @@ ScanTheList:
             Else
                 ' Without a user label, the text comes from the language lookup keyed by the
                 ' column name, with the English wording passed as the second argument.
-                Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("SubsidyDsc", "Subsidy")
+                Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("SubsidyDsc", "Subsidy")
             End If
         End Get
     End Property
@@ -201,7 +201,7 @@ ScanTheList:
             If Me.UserGetLabelDsc(NameOf(Subsidy_SubsidyFullDsc), labeldsc) Then
                 Return labeldsc
             Else
-                Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("SubsidyFullDsc", "Subsidy Full")
+                Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("SubsidyFullDsc", "Subsidy Full")
             End If
         End Get
     End Property
@@ -253,7 +253,7 @@ ScanTheList:
             If Me.UserGetLabelDsc(NameOf(Subsidy_SchoolID), labeldsc) Then
                 Return labeldsc
             Else
-                Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("SchoolID", "School ID")
+                Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("SchoolID", "School ID")
             End If
         End Get
     End Property
@@ -321,7 +321,7 @@ ScanTheList:
             If Me.UserGetLabelDsc(NameOf(Subsidy_SubsidyType), labeldsc) Then
                 Return labeldsc
             Else
-                Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("SubsidyType", "Subsidy Type")
+                Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("SubsidyType", "Subsidy Type")
             End If
         End Get
     End Property
@@ -421,7 +421,7 @@ ScanTheList:
             If Me.UserGetLabelDsc(NameOf(Subsidy_SubsidyValue), labeldsc) Then
                 Return labeldsc
             Else
-                Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("SubsidyValue", "Subsidy Value")
+                Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("SubsidyValue", "Subsidy Value")
             End If
         End Get
     End Property
@@ -475,7 +475,7 @@ ScanTheList:
             If Me.UserGetLabelDsc(NameOf(Subsidy_SubsidyCoversOutOfSchoolActivity), labeldsc) Then
                 Return labeldsc
             Else
-                Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("SubsidyCoversOutOfSchoolActivity", "Subsidy Covers Out Of School Activity")
+                Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("SubsidyCoversOutOfSchoolActivity", "Subsidy Covers Out Of School Activity")
             End If
         End Get
     End Property
@@ -519,7 +519,7 @@ ScanTheList:
             If Me.UserGetLabelDsc(NameOf(Subsidy_SubsidyCoversTuition), labeldsc) Then
                 Return labeldsc
             Else
-                Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("SubsidyCoversTuition", "Subsidy Covers Tuition")
+                Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("SubsidyCoversTuition", "Subsidy Covers Tuition")
             End If
         End Get
     End Property
@@ -561,7 +561,7 @@ ScanTheList:
             If Me.UserGetLabelDsc(NameOf(Subsidy_SubsidyCoversHire), labeldsc) Then
                 Return labeldsc
             Else
-                Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("SubsidyCoversHire", "Subsidy Covers Hire")
+                Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("SubsidyCoversHire", "Subsidy Covers Hire")
             End If
         End Get
     End Property
@@ -605,7 +605,7 @@ ScanTheList:
             If Me.UserGetLabelDsc(NameOf(Subsidy_FromSchoolYear), labeldsc) Then
                 Return labeldsc
             Else
-                Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("FromSchoolYear", "From School Year")
+                Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("FromSchoolYear", "From School Year")
             End If
         End Get
     End Property
@@ -650,7 +650,7 @@ ScanTheList:
             If Me.UserGetLabelDsc(NameOf(Subsidy_ToSchoolYear), labeldsc) Then
                 Return labeldsc
             Else
-                Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ToSchoolYear", "To School Year")
+                Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("ToSchoolYear", "To School Year")
             End If
         End Get
     End Property
@@ -692,7 +692,7 @@ ScanTheList:
             If Me.UserGetLabelDsc(NameOf(Subsidy_LimitToOne), labeldsc) Then
                 Return labeldsc
             Else
-                Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("LimitToOne", "Limit To One")
+                Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("LimitToOne", "Limit To One")
             End If
         End Get
     End Property
@@ -734,7 +734,7 @@ ScanTheList:
             If Me.UserGetLabelDsc(NameOf(Subsidy_OfferApplicants), labeldsc) Then
                 Return labeldsc
             Else
-                Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("OfferApplicants", "Offer Applicants")
+                Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("OfferApplicants", "Offer Applicants")
             End If
         End Get
     End Property
@@ -776,7 +776,7 @@ ScanTheList:
             If Me.UserGetLabelDsc(NameOf(Subsidy_Archive), labeldsc) Then
                 Return labeldsc
             Else
-                Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("Archive", "Archive")
+                Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("Archive", "Archive")
             End If
         End Get
     End Property

@@ -136,7 +136,7 @@ Partial Public Class EventDelegateViewModel
       ' A user-defined label wins. Otherwise the language table is asked for "Discount", with
       ' "Discount" as the fallback text.
       If UserGetLabelDsc("Discount", TheText) = False Then
-        Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("Discount", "Discount")
+        Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("Discount", "Discount")
       End If
       Return TheText
     End Get
@@ -255,7 +255,7 @@ Partial Public Class EventDelegateViewModel
     Get
       Dim TheText As String = ""
       If UserGetLabelDsc("DiscountCodeAmt", TheText) = False Then
-        Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("DiscountCodeAmt", "Discount Code Amt")
+        Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("DiscountCodeAmt", "Discount Code Amt")
       End If
       Return TheText
     End Get
@@ -395,7 +395,7 @@ Partial Public Class EventDelegateViewModel
       If UserGetLabelDsc("DiscountCodeID", TheText) = False Then
         ' The fallback text "Discount Code ID" is used only when neither a user label nor a
         ' language entry exists.
-        Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("DiscountCodeID", "Discount Code ID")
+        Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("DiscountCodeID", "Discount Code ID")
       End If
       Return TheText
     End Get
@@ -499,7 +499,7 @@ Partial Public Class EventDelegateViewModel
       If UserGetLabelDsc("DiscountDsc", TheText) = False Then
         ' The label key is "DiscountDsc", but the fallback text is "Discount", the same as the
         ' Discount label.
-        Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("DiscountDsc", "Discount")
+        Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("DiscountDsc", "Discount")
       End If
       Return TheText
     End Get
@@ -598,7 +598,7 @@ Partial Public Class EventDelegateViewModel
     Get
       Dim TheText As String = ""
       If UserGetLabelDsc("EventDelegate", TheText) = False Then
-        Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("EventDelegate", "Event Delegate")
+        Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("EventDelegate", "Event Delegate")
       End If
       Return TheText
     End Get
@@ -695,7 +695,7 @@ Partial Public Class EventDelegateViewModel
     Get
       Dim TheText As String = ""
       If UserGetLabelDsc("EventID", TheText) = False Then
-        Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("EventID", "Event ID")
+        Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("EventID", "Event ID")
       End If
       Return TheText
     End Get
@@ -793,7 +793,7 @@ Partial Public Class EventDelegateViewModel
     Get
       Dim TheText As String = ""
       If UserGetLabelDsc("Experience", TheText) = False Then
-        Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("Experience", "Experience")
+        Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("Experience", "Experience")
       End If
       Return TheText
     End Get
@@ -913,7 +913,7 @@ Partial Public Class EventDelegateViewModel
     Get
       Dim TheText As String = ""
       If UserGetLabelDsc("Fee", TheText) = False Then
-        Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("Fee", "Fee")
+        Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("Fee", "Fee")
       End If
       Return TheText
     End Get

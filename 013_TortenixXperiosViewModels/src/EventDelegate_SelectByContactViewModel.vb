@@ -4,8 +4,7 @@ Imports Tortenix.Xperios.Shared.ViewModels
 Imports Tortenix.Xperios.Models
 
 Partial Public Class EventDelegate_SelectByContactViewModel
-    Inherits ListItemBaseViewModel(Of EventDelegate_SelectByContactViewModel, EventDelegate_SelectByContactModel, EventDelegate_SelectByContactViewModelCollection)
-    Implements IUpdateableViewModel, IContainerViewModel
+    Inherits ListItemBaseViewModel
 
     '****************************************************
     'ViewModel for EventDelegate_SelectByContactViewModel  
@@ -1726,7 +1725,7 @@ Partial Public Class EventDelegate_SelectByContactViewModel
     ''' NOTE: This function is key to calling Functions and Database Updates
     ''' e.g. Client.LoadContact (where the contact collection is a child of client)
     ''' </summary>
-    Public ReadOnly Property ParentUpdateableViewModel As Tortenix.Core.ViewModels.IUpdateableViewModel Implements Tortenix.Core.ViewModels.IUpdateableViewModel.ParentUpdateableViewModel
+    Public ReadOnly Property ParentUpdateableViewModel As Tortenix.Core.ViewModels.IUpdateableViewModel
         Get
             ' A row without a collection has no parent view model, so Nothing is returned here
             ' instead of failing on ParentCollection. This covers design mode and a Nothing
@@ -1744,7 +1743,7 @@ Partial Public Class EventDelegate_SelectByContactViewModel
     ''' NOTE: This function is key to calling Functions and Database Updates
     ''' e.g. Client.LoadContact (where the contact collection is a child of client)
     ''' </summary>
-    Public ReadOnly Property ParentContainerViewModel As Tortenix.Core.ViewModels.IContainerViewModel Implements Tortenix.Core.ViewModels.IContainerViewModel.ParentContainerViewModel
+    Public ReadOnly Property ParentContainerViewModel As Tortenix.Core.ViewModels.IContainerViewModel
         Get
             ' Same rule as ParentUpdateableViewModel: a row with no collection has no container
             ' parent, and Nothing is returned.

@@ -9,7 +9,7 @@ Imports Tortenix.Xperios.Models
 ''' heading for each column.
 ''' </summary>
 Public Class EventDelegate_SelectForOfferViewModelCollection
-    Inherits TortenixCore.ViewModels.ListBaseViewModelCollection(Of EventDelegate_SelectForOfferViewModel)
+    Inherits ListBaseViewModelCollection(Of EventDelegate_SelectForOfferViewModel)
 
 #Region "Constructors/Destruction"
 
@@ -26,7 +26,7 @@ Public Class EventDelegate_SelectForOfferViewModelCollection
     ''' Root and parent are set before InitialiseViewModel runs, so initialisation already sees
     ''' them.
     ''' </summary>
-    Public Sub New(RootViewModel As TortenixCoreInterfaces.IUpdateableViewModel, ParentViewModel As TortenixCoreInterfaces.IUpdateableViewModel)
+    Public Sub New(RootViewModel As IUpdateableViewModel, ParentViewModel As IUpdateableViewModel)
 
         Me.SetRootViewModel(RootViewModel)
 

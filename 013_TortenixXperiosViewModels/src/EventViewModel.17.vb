@@ -750,7 +750,7 @@ Partial Public Class EventViewModel
     End Sub
 
 
-    Public Overrides Function FilterLookup(Of T)(LKName As String, LKList As System.Collections.Generic.List(Of T)) As System.Collections.Generic.List(Of T)
+    Public Overrides Function FilterLookup(Of T As ILKBaseViewModel)(LKName As String, LKList As System.Collections.Generic.List(Of T)) As System.Collections.Generic.List(Of T)
         Select Case LKName
             Case "TortenixForm"
                 'Criteria applied to TortenixFormType when searching for TortenixForm

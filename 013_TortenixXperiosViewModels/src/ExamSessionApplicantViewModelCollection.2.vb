@@ -3,7 +3,7 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ExamSessionApplicantViewModelCollection
-    Inherits ViewModelCollectionBase
+    Inherits PupilActivityViewModelCollection
 
 #Region "Lookup by Other ID Functions"
 

@@ -14,7 +14,7 @@ Public Class ExamSessionSubjectViewModelCollection
 	''' IsDependancyViewModel defaults to True, so pick-lists come from ParentViewModel unless False
 	''' is passed.
 	''' </summary>
-	Public Sub New(RootViewModel As Core.IUpdateableViewModel, ParentViewModel As Core.IUpdateableViewModel, Optional ByVal IsDependancyViewModel As Boolean = True)
+	Public Sub New(RootViewModel As IUpdateableViewModel, ParentViewModel As IUpdateableViewModel, Optional ByVal IsDependancyViewModel As Boolean = True)
 		MyBase.SetRootViewModel(RootViewModel)
 		Me.ParentViewModel = ParentViewModel
 		Me.IsDependancyViewModel = IsDependancyViewModel

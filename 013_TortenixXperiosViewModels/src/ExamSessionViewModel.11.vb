@@ -121,7 +121,7 @@ Partial Public Class ExamSessionViewModel
     End Sub
 
 
-    Public Overloads Overrides Function FilterLookup(Of T)(LKName As String, LKList As List(Of T)) As List(Of T)
+    Public Overloads Overrides Function FilterLookup(Of T As ILKBaseViewModel)(LKName As String, LKList As List(Of T)) As List(Of T)
 
         Select Case LKName
 

@@ -295,7 +295,7 @@ Public Class ExtractDataViewModel
         End Set
     End Property
 
-    Public ReadOnly Property DisplayHeader As Boolean Implements IExcelViewModel.DisplayHeader
+    Public ReadOnly Property DisplayHeader As Boolean
         Get
             Return True
 

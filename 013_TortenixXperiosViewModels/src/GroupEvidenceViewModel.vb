@@ -516,7 +516,7 @@ Partial Public Class GroupEvidenceViewModel
     Private m_URI As String
 
 
-    Public Overrides ReadOnly Property RootViewModel() As Tortenix.Xperios.Core.IUpdateableViewModel
+    Public Overrides ReadOnly Property RootViewModel() As IUpdateableViewModel
         Get
             ' A view model with no collection has no root.
             If ParentCollection Is Nothing Then

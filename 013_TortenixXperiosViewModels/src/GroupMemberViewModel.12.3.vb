@@ -99,7 +99,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim resultString As String = ""
             If Not UserGetLabelDsc("ActivityRate_FreePeriods", resultString) Then
-                resultString = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("FreePeriods", "Free Periods")
+                resultString = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("FreePeriods", "Free Periods")
             End If
             Return resultString
         End Get
@@ -215,7 +215,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim resultString As String = ""
             If Not UserGetLabelDsc("ActivityRate_OfferTermBreakStart", resultString) Then
-                resultString = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("OfferTermBreakStart", "Offer Term Break Start")
+                resultString = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("OfferTermBreakStart", "Offer Term Break Start")
             End If
             Return resultString
         End Get
@@ -266,7 +266,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim resultString As String = ""
             If Not UserGetLabelDsc("ActivityRate_OfferDelivery", resultString) Then
-                resultString = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("OfferDelivery", "Offer Delivery")
+                resultString = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("OfferDelivery", "Offer Delivery")
             End If
             Return resultString
         End Get
@@ -316,7 +316,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim resultString As String = ""
             If Not UserGetLabelDsc("ActivityRate_RequestDeposit", resultString) Then
-                resultString = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("RequestDeposit", "Request Deposit")
+                resultString = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("RequestDeposit", "Request Deposit")
             End If
             Return resultString
         End Get
@@ -366,7 +366,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim resultString As String = ""
             If Not UserGetLabelDsc("ActivityRate_FreeIfPupilInCentreTuition", resultString) Then
-                resultString = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("FreeIfPupilInCentreTuition", "Free If Pupil In Centre Tuition")
+                resultString = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("FreeIfPupilInCentreTuition", "Free If Pupil In Centre Tuition")
             End If
             Return resultString
         End Get
@@ -416,7 +416,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim resultString As String = ""
             If Not UserGetLabelDsc("ActivityRate_FreeIfPupilInDirectSchoolTuition", resultString) Then
-                resultString = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("FreeIfPupilInDirectSchoolTuition", "Free If Pupil In Direct School Tuition")
+                resultString = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("FreeIfPupilInDirectSchoolTuition", "Free If Pupil In Direct School Tuition")
             End If
             Return resultString
         End Get
@@ -466,7 +466,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim resultString As String = ""
             If Not UserGetLabelDsc("ActivityRate_FreeIfPupilInIndirectSchoolTuition", resultString) Then
-                resultString = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("FreeIfPupilInIndirectSchoolTuition", "Free If Pupil In Indirect School Tuition")
+                resultString = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("FreeIfPupilInIndirectSchoolTuition", "Free If Pupil In Indirect School Tuition")
             End If
             Return resultString
         End Get
@@ -516,7 +516,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim resultString As String = ""
             If Not UserGetLabelDsc("ActivityRate_FreeIfPupilInGroup", resultString) Then
-                resultString = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("FreeIfPupilInGroup", "Free If Pupil In Group")
+                resultString = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("FreeIfPupilInGroup", "Free If Pupil In Group")
             End If
             Return resultString
         End Get
@@ -566,7 +566,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim resultString As String = ""
             If Not UserGetLabelDsc("ActivityRate_Archive", resultString) Then
-                resultString = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("Archive", "Archive")
+                resultString = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("Archive", "Archive")
             End If
             Return resultString
         End Get
@@ -709,7 +709,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim resultString As String = ""
             If Not UserGetLabelDsc("AuditionApplicant_Audition", resultString) Then
-                resultString = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("Audition", "Audition")
+                resultString = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("Audition", "Audition")
             End If
             Return resultString
         End Get
@@ -760,7 +760,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim resultString As String = ""
             If Not UserGetLabelDsc("AuditionApplicant_PupilID", resultString) Then
-                resultString = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("PupilID", "Pupil ID")
+                resultString = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("PupilID", "Pupil ID")
             End If
             Return resultString
         End Get
@@ -812,7 +812,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim resultString As String = ""
             If Not UserGetLabelDsc("AuditionApplicant_Debtor", resultString) Then
-                resultString = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("Debtor", "Debtor")
+                resultString = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("Debtor", "Debtor")
             End If
             Return resultString
         End Get
@@ -864,7 +864,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim resultString As String = ""
             If Not UserGetLabelDsc("AuditionApplicant_Booker", resultString) Then
-                resultString = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("Booker", "Booker")
+                resultString = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("Booker", "Booker")
             End If
             Return resultString
         End Get
@@ -917,7 +917,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim resultString As String = ""
             If Not UserGetLabelDsc("AuditionApplicant_InvoiceTransID", resultString) Then
-                resultString = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("InvoiceTransID", "Invoice Trans ID")
+                resultString = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("InvoiceTransID", "Invoice Trans ID")
             End If
             Return resultString
         End Get

@@ -35,7 +35,7 @@ Partial Public Class GroupMemberViewModel
       ' The second argument is the same unspaced text as the key, unlike the spaced captions
       ' passed for the other fields.
       If Not Me.UserGetLabelDsc("InviteAuditionApplicant_VATRate", strResult) Then
-        strResult = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("VATRate", "VATRate")
+        strResult = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("VATRate", "VATRate")
       End If
       Return strResult
     End Get
@@ -101,7 +101,7 @@ Partial Public Class GroupMemberViewModel
     Get
       Dim strResult As String = ""
       If Not Me.UserGetLabelDsc("InviteAuditionApplicant_GoodsValue", strResult) Then
-        strResult = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("GoodsValue", "Goods Value")
+        strResult = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("GoodsValue", "Goods Value")
       End If
       Return strResult
     End Get
@@ -159,7 +159,7 @@ Partial Public Class GroupMemberViewModel
     Get
       Dim strResult As String = ""
       If Not Me.UserGetLabelDsc("InviteAuditionApplicant_VATValue", strResult) Then
-        strResult = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("VATValue", "VATValue")
+        strResult = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("VATValue", "VATValue")
       End If
       Return strResult
     End Get
@@ -207,7 +207,7 @@ Partial Public Class GroupMemberViewModel
     Get
       Dim strResult As String = ""
       If Not Me.UserGetLabelDsc("InviteAuditionApplicant_InterestSource", strResult) Then
-        strResult = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("InterestSource", "Interest Source")
+        strResult = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("InterestSource", "Interest Source")
       End If
       Return strResult
     End Get
@@ -253,7 +253,7 @@ Partial Public Class GroupMemberViewModel
     Get
       Dim strResult As String = ""
       If Not Me.UserGetLabelDsc("InviteAuditionApplicant_AdditionalInformationForm", strResult) Then
-        strResult = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("AdditionalInformationForm", "Additional Information Form")
+        strResult = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("AdditionalInformationForm", "Additional Information Form")
       End If
       Return strResult
     End Get
@@ -318,7 +318,7 @@ Partial Public Class GroupMemberViewModel
     Get
       Dim strResult As String = ""
       If Not Me.UserGetLabelDsc("InviteAuditionApplicant_LeaveRequestDate", strResult) Then
-        strResult = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("LeaveRequestDate", "Leave Request Date")
+        strResult = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("LeaveRequestDate", "Leave Request Date")
       End If
       Return strResult
     End Get
@@ -368,7 +368,7 @@ Partial Public Class GroupMemberViewModel
     Get
       Dim strResult As String = ""
       If Not Me.UserGetLabelDsc("InviteAuditionApplicant_LeaveRequestInfo", strResult) Then
-        strResult = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("LeaveRequestInfo", "Leave Request Info")
+        strResult = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("LeaveRequestInfo", "Leave Request Info")
       End If
       Return strResult
     End Get
@@ -415,7 +415,7 @@ Partial Public Class GroupMemberViewModel
     Get
       Dim strResult As String = ""
       If Not Me.UserGetLabelDsc("InviteAuditionApplicant_LeaveReason", strResult) Then
-        strResult = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("LeaveReason", "Leave Reason")
+        strResult = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("LeaveReason", "Leave Reason")
       End If
       Return strResult
     End Get
@@ -459,7 +459,7 @@ Partial Public Class GroupMemberViewModel
     Get
       Dim strResult As String = ""
       If Not Me.UserGetLabelDsc("InviteAuditionApplicant_LeaveReasonInfo", strResult) Then
-        strResult = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("LeaveReasonInfo", "Leave Reason Info")
+        strResult = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("LeaveReasonInfo", "Leave Reason Info")
       End If
       Return strResult
     End Get
@@ -518,7 +518,7 @@ Partial Public Class GroupMemberViewModel
     Get
       Dim strResult As String = ""
       If Not Me.UserGetLabelDsc("InviteAuditionApplicant_FinishDate", strResult) Then
-        strResult = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("FinishDate", "Finish Date")
+        strResult = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("FinishDate", "Finish Date")
       End If
       Return strResult
     End Get
@@ -575,7 +575,7 @@ Partial Public Class GroupMemberViewModel
     Get
       Dim strResult As String = ""
       If Not Me.UserGetLabelDsc("InviteAuditionApplicant_ChangeRequestDate", strResult) Then
-        strResult = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ChangeRequestDate", "Change Request Date")
+        strResult = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("ChangeRequestDate", "Change Request Date")
       End If
       Return strResult
     End Get
@@ -623,7 +623,7 @@ Partial Public Class GroupMemberViewModel
     Get
       Dim strResult As String = ""
       If Not Me.UserGetLabelDsc("InviteAuditionApplicant_ChangeRequestInfo", strResult) Then
-        strResult = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ChangeRequestInfo", "Change Request Info")
+        strResult = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("ChangeRequestInfo", "Change Request Info")
       End If
       Return strResult
     End Get
@@ -672,7 +672,7 @@ Partial Public Class GroupMemberViewModel
     Get
       Dim strResult As String = ""
       If Not Me.UserGetLabelDsc("InviteAuditionApplicant_Reason", strResult) Then
-        strResult = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("Reason", "Reason")
+        strResult = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("Reason", "Reason")
       End If
       Return strResult
     End Get
@@ -718,7 +718,7 @@ Partial Public Class GroupMemberViewModel
     Get
       Dim strResult As String = ""
       If Not Me.UserGetLabelDsc("InviteAuditionApplicant_Experience", strResult) Then
-        strResult = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("Experience", "Experience")
+        strResult = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("Experience", "Experience")
       End If
       Return strResult
     End Get
@@ -764,7 +764,7 @@ Partial Public Class GroupMemberViewModel
     Get
       Dim strResult As String = ""
       If Not Me.UserGetLabelDsc("InviteAuditionApplicant_AuditionTimeSlot", strResult) Then
-        strResult = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("AuditionTimeSlot", "Audition Time Slot")
+        strResult = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("AuditionTimeSlot", "Audition Time Slot")
       End If
       Return strResult
     End Get

@@ -76,7 +76,7 @@ Partial Public Class GroupMemberViewModel
             Dim ret1 As String = ""
             ' A label supplied by the hook takes priority. Otherwise the text comes from the
             ' language lookup by key, with the second argument as the default caption.
-            If UserGetLabelDsc("Term3InvoiceLineID_MultiDiscount", ret1) = False Then ret1 = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("MultiDiscount", "Multi Discount")
+            If UserGetLabelDsc("Term3InvoiceLineID_MultiDiscount", ret1) = False Then ret1 = Xperios.ViewModels.XperiosLanguage.GetLanguageString("MultiDiscount", "Multi Discount")
             Return ret1
         End Get
     End Property
@@ -131,7 +131,7 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property Term3InvoiceLineID_Discount_Label As String
         Get
             Dim ret1 As String = ""
-            If UserGetLabelDsc("Term3InvoiceLineID_Discount", ret1) = False Then ret1 = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("Discount", "Discount")
+            If UserGetLabelDsc("Term3InvoiceLineID_Discount", ret1) = False Then ret1 = Xperios.ViewModels.XperiosLanguage.GetLanguageString("Discount", "Discount")
             Return ret1
         End Get
     End Property
@@ -186,7 +186,7 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property Term3InvoiceLineID_GoodsValue_Label As String
         Get
             Dim ret1 As String = ""
-            If UserGetLabelDsc("Term3InvoiceLineID_GoodsValue", ret1) = False Then ret1 = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("GoodsValue", "Goods Value")
+            If UserGetLabelDsc("Term3InvoiceLineID_GoodsValue", ret1) = False Then ret1 = Xperios.ViewModels.XperiosLanguage.GetLanguageString("GoodsValue", "Goods Value")
             Return ret1
         End Get
     End Property
@@ -241,7 +241,7 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property Term3InvoiceLineID_VATValue_Label As String
         Get
             Dim ret1 As String = ""
-            If UserGetLabelDsc("Term3InvoiceLineID_VATValue", ret1) = False Then ret1 = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("VATValue", "VATValue")
+            If UserGetLabelDsc("Term3InvoiceLineID_VATValue", ret1) = False Then ret1 = Xperios.ViewModels.XperiosLanguage.GetLanguageString("VATValue", "VATValue")
             Return ret1
         End Get
     End Property
@@ -291,7 +291,7 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property Term3InvoiceLineID_Narrative_Label As String
         Get
             Dim ret1 As String = ""
-            If UserGetLabelDsc("Term3InvoiceLineID_Narrative", ret1) = False Then ret1 = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("Narrative", "Narrative")
+            If UserGetLabelDsc("Term3InvoiceLineID_Narrative", ret1) = False Then ret1 = Xperios.ViewModels.XperiosLanguage.GetLanguageString("Narrative", "Narrative")
             Return ret1
         End Get
     End Property
@@ -342,7 +342,7 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property Term3InvoiceLineID_LedgerCode_Label As String
         Get
             Dim ret1 As String = ""
-            If UserGetLabelDsc("Term3InvoiceLineID_LedgerCode", ret1) = False Then ret1 = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("LedgerCode", "Ledger Code")
+            If UserGetLabelDsc("Term3InvoiceLineID_LedgerCode", ret1) = False Then ret1 = Xperios.ViewModels.XperiosLanguage.GetLanguageString("LedgerCode", "Ledger Code")
             Return ret1
         End Get
     End Property
@@ -393,7 +393,7 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property Term3InvoiceLineID_ServiceType_Label As String
         Get
             Dim ret1 As String = ""
-            If UserGetLabelDsc("Term3InvoiceLineID_ServiceType", ret1) = False Then ret1 = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ServiceType", "Service Type")
+            If UserGetLabelDsc("Term3InvoiceLineID_ServiceType", ret1) = False Then ret1 = Xperios.ViewModels.XperiosLanguage.GetLanguageString("ServiceType", "Service Type")
             Return ret1
         End Get
     End Property
@@ -494,7 +494,7 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property Term3InvoiceLineID_SourceType_Label As String
         Get
             Dim ret1 As String = ""
-            If UserGetLabelDsc("Term3InvoiceLineID_SourceType", ret1) = False Then ret1 = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("SourceType", "Source Type")
+            If UserGetLabelDsc("Term3InvoiceLineID_SourceType", ret1) = False Then ret1 = Xperios.ViewModels.XperiosLanguage.GetLanguageString("SourceType", "Source Type")
             Return ret1
         End Get
     End Property
@@ -751,7 +751,7 @@ Partial Public Class GroupMemberViewModel
             Dim ret1 As String = ""
             ' The hook's label comes first. The language lookup with key "SourceID" is used only
             ' when the hook reports False.
-            If UserGetLabelDsc("Term3InvoiceLineID_SourceID", ret1) = False Then ret1 = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("SourceID", "Source ID")
+            If UserGetLabelDsc("Term3InvoiceLineID_SourceID", ret1) = False Then ret1 = Xperios.ViewModels.XperiosLanguage.GetLanguageString("SourceID", "Source ID")
             Return ret1
         End Get
     End Property
@@ -802,7 +802,7 @@ Partial Public Class GroupMemberViewModel
     Public ReadOnly Property Term3InvoiceLineID_ActivityRate_Label As String
         Get
             Dim ret1 As String = ""
-            If UserGetLabelDsc("Term3InvoiceLineID_ActivityRate", ret1) = False Then ret1 = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ActivityRate", "Activity Rate")
+            If UserGetLabelDsc("Term3InvoiceLineID_ActivityRate", ret1) = False Then ret1 = Xperios.ViewModels.XperiosLanguage.GetLanguageString("ActivityRate", "Activity Rate")
             Return ret1
         End Get
     End Property

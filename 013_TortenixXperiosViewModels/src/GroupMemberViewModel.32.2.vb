@@ -90,7 +90,7 @@ Partial Public Class GroupMemberViewModel
             ' The user label wins, else the "PaidValue" language string with "Paid Value" as its
             ' fallback.
             If UserGetLabelDsc("Term5InvoiceLineID_PaidValue", strValue) Then Return strValue
-            Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("PaidValue", "Paid Value")
+            Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("PaidValue", "Paid Value")
         End Get
     End Property
 

@@ -159,7 +159,7 @@ Partial Public Class GroupMemberViewModel
             Dim s As String = ""
             If UserGetLabelDsc("PupilID_SEN", s) Then
             Else
-                s = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("SEN", "SEN")
+                s = Xperios.ViewModels.XperiosLanguage.GetLanguageString("SEN", "SEN")
             End If
             Return s
         End Get

@@ -2,7 +2,7 @@ Imports Tortenix.Core
 Imports Tortenix.Core.ViewModels
 Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.ViewModels.XperiosEnums
-Imports Tortenix.Xperios.Shared.ViewModels.XperiosLanguage
+Imports Tortenix.Xperios.ViewModels.XperiosLanguage
 Imports Tortenix.Xperios.Shared.ViewModels.XperiosMessageBox
 
 Partial Public Class GroupMemberViewModel

@@ -4,7 +4,7 @@
 ''' <remarks>Although this class is partial and can be extended, any changes will be lost when changes are made to the table and the view model regenerated.</remarks>
 
 Partial Public Class GroupMember_FeeCalculation_PaymentScheduleViewModelCollection
-    Inherits Global.Tortenix.Xperios.Core.ListBaseViewModelCollection(Of GroupMember_FeeCalculation_PaymentScheduleViewModel)
+    Inherits ListBaseViewModelCollection(Of GroupMember_FeeCalculation_PaymentScheduleViewModel)
 
 #Region "New Instance"
 

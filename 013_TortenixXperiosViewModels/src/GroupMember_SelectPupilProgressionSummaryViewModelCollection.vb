@@ -12,7 +12,7 @@ Public Class GroupMember_SelectPupilProgressionSummaryViewModelCollection
 
    End Sub
 
-   Public Sub New(ByVal ParentContainerViewModel As Core.ViewModels.IContainerViewModel)
+   Public Sub New(ByVal ParentContainerViewModel As IContainerViewModel)
       MyBase.New()
 
       ' Standalone or dialog use has no parent view models and is not a dependency of another
@@ -30,9 +30,9 @@ Public Class GroupMember_SelectPupilProgressionSummaryViewModelCollection
 
    End Sub
 
-   Public Sub New(ByVal ParentUpdateableViewModel As Core.ViewModels.IUpdateableViewModel,
-                  ByVal ParentContainerViewModel As Core.ViewModels.IContainerViewModel,
-                  Optional ParentViewModel As Core.ViewModels.IUpdateableViewModel = Nothing)
+   Public Sub New(ByVal ParentUpdateableViewModel As IUpdateableViewModel,
+                  ByVal ParentContainerViewModel As IContainerViewModel,
+                  Optional ParentViewModel As IUpdateableViewModel = Nothing)
       MyBase.New()
 
       Me.ParentUpdateableViewModel = ParentUpdateableViewModel

@@ -4,7 +4,7 @@ Imports Zendevio.ViewModels
 Imports Tortenix.Xperios.Models
 
 Public Class GroupMember_SelectPupilSummaryViewModelCollection
-    Inherits Core.ViewModels.ListBaseViewModelCollection(Of GroupMember_SelectPupilSummaryViewModel)
+    Inherits ListBaseViewModelCollection(Of GroupMember_SelectPupilSummaryViewModel)
 
 #Region "Constructors"
     Public Sub New()
@@ -12,7 +12,7 @@ Public Class GroupMember_SelectPupilSummaryViewModelCollection
 
     End Sub
 
-    Public Sub New(ParentContainerViewModel As Core.ViewModels.IContainerViewModel)
+    Public Sub New(ParentContainerViewModel As IContainerViewModel)
         MyBase.New()
         ' With only a container, the list has no updateable parent and is not a dependency
         ' view model.
@@ -25,9 +25,9 @@ Public Class GroupMember_SelectPupilSummaryViewModelCollection
         DefineMenuToolBar()
     End Sub
 
-    Public Sub New(ParentUpdateableViewModel As Core.ViewModels.IUpdateableViewModel,
-                   ParentContainerViewModel As Core.ViewModels.IContainerViewModel,
-                   Optional ParentViewModel As Core.ViewModels.IUpdateableViewModel = Nothing)
+    Public Sub New(ParentUpdateableViewModel As IUpdateableViewModel,
+                   ParentContainerViewModel As IContainerViewModel,
+                   Optional ParentViewModel As IUpdateableViewModel = Nothing)
         MyBase.New()
         Me.ParentUpdateableViewModel = ParentUpdateableViewModel
         ' When no separate parent is given, the updateable parent also serves as

@@ -332,7 +332,7 @@ Partial Public Class GroupViewModel
 
     End Sub
 
-    Public Overrides Function FilterLookup(Of T As LookupBaseModel)(LKName As String, LKList As List(Of T)) As List(Of T)
+    Public Overrides Function FilterLookup(Of T As ILKBaseViewModel)(LKName As String, LKList As List(Of T)) As List(Of T)
         Select Case LKName
             Case "ServiceType"
                 ' Archived entries are always dropped. Each entry is cast through Object to

@@ -91,7 +91,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
             Dim Dsc As String = ""
             ' A label from UserGetLabelDsc wins. When it returns False, the language string
             ' "ActivityLevel" is used, with the English text as its default.
-            If UserGetLabelDsc(FieldName:="ActivityLevel", Dsc:=Dsc) = False Then
+            If UserGetLabelDsc("ActivityLevel", Dsc) = False Then
                 Return XperiosLanguage.GetLanguageString(strID:="ActivityLevel", DefaultVal:="Activity Level")
             End If
             Return Dsc
@@ -124,7 +124,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
     Public ReadOnly Property ActivityLevel_Visible As Boolean
         Get
             ' Check Visibility Level One (Developer)
-            Dim CheckLevelOne As TortenixCoreEnums.CheckVisibilityEnum = UserCodeCheckVisibility(FieldName:="ActivityLevel")
+            Dim CheckLevelOne As TortenixCoreEnums.CheckVisibilityEnum = UserCodeCheckVisibility("ActivityLevel")
             ' A developer rule from UserCodeCheckVisibility has the final say. Hide or Show is
             ' returned at once, whatever the view mode or value.
             If CheckLevelOne = TortenixCoreEnums.CheckVisibilityEnum.Hide Then
@@ -152,7 +152,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
 
     Public ReadOnly Property ActivityLevel_ToolTip As String
         Get
-            Dim Dsc As String = UserDefinedToolTip(FieldName:="ActivityLevel")
+            Dim Dsc As String = UserDefinedToolTip("ActivityLevel")
             ' An empty user tooltip, or Nothing since VB treats it as "", falls back to the
             ' language resource "ActivityLevel_ToolTip".
             If Dsc = "" Then
@@ -201,7 +201,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
     Public ReadOnly Property ActivitySection_Label As String
         Get
             Dim Dsc As String = ""
-            If UserGetLabelDsc(FieldName:="ActivitySection", Dsc:=Dsc) = False Then
+            If UserGetLabelDsc("ActivitySection", Dsc) = False Then
                 Return XperiosLanguage.GetLanguageString(strID:="ActivitySection", DefaultVal:="Activity Section")
             End If
             Return Dsc
@@ -233,7 +233,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
     Public ReadOnly Property ActivitySection_Visible As Boolean
         Get
             ' Check Visibility Level One (Developer)
-            Dim CheckLevelOne As TortenixCoreEnums.CheckVisibilityEnum = UserCodeCheckVisibility(FieldName:="ActivitySection")
+            Dim CheckLevelOne As TortenixCoreEnums.CheckVisibilityEnum = UserCodeCheckVisibility("ActivitySection")
             If CheckLevelOne = TortenixCoreEnums.CheckVisibilityEnum.Hide Then
                 Return False
             ElseIf CheckLevelOne = TortenixCoreEnums.CheckVisibilityEnum.Show Then
@@ -256,7 +256,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
 
     Public ReadOnly Property ActivitySection_ToolTip As String
         Get
-            Dim Dsc As String = UserDefinedToolTip(FieldName:="ActivitySection")
+            Dim Dsc As String = UserDefinedToolTip("ActivitySection")
             If Dsc = "" Then
                 Return XperiosLanguage.GetLanguageString(strID:="ActivitySection_ToolTip", DefaultVal:="Enter Activity Section")
             End If
@@ -300,7 +300,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
     Public ReadOnly Property AgeFrom_Label As String
         Get
             Dim Dsc As String = ""
-            If UserGetLabelDsc(FieldName:="AgeFrom", Dsc:=Dsc) = False Then
+            If UserGetLabelDsc("AgeFrom", Dsc) = False Then
                 Return XperiosLanguage.GetLanguageString(strID:="AgeFrom", DefaultVal:="Age From")
             End If
             Return Dsc
@@ -310,7 +310,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
     Public ReadOnly Property AgeFrom_Visible As Boolean
         Get
             ' Check Visibility Level One (Developer)
-            Dim CheckLevelOne As TortenixCoreEnums.CheckVisibilityEnum = UserCodeCheckVisibility(FieldName:="AgeFrom")
+            Dim CheckLevelOne As TortenixCoreEnums.CheckVisibilityEnum = UserCodeCheckVisibility("AgeFrom")
             If CheckLevelOne = TortenixCoreEnums.CheckVisibilityEnum.Hide Then
                 Return False
             ElseIf CheckLevelOne = TortenixCoreEnums.CheckVisibilityEnum.Show Then
@@ -329,7 +329,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
 
     Public ReadOnly Property AgeFrom_ToolTip As String
         Get
-            Dim Dsc As String = UserDefinedToolTip(FieldName:="AgeFrom")
+            Dim Dsc As String = UserDefinedToolTip("AgeFrom")
             If Dsc = "" Then
                 Return XperiosLanguage.GetLanguageString(strID:="AgeFrom_ToolTip", DefaultVal:="Enter Age From")
             End If
@@ -375,7 +375,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
     Public ReadOnly Property AgeTo_Label As String
         Get
             Dim Dsc As String = ""
-            If UserGetLabelDsc(FieldName:="AgeTo", Dsc:=Dsc) = False Then
+            If UserGetLabelDsc("AgeTo", Dsc) = False Then
                 Return XperiosLanguage.GetLanguageString(strID:="AgeTo", DefaultVal:="Age To")
             End If
             Return Dsc
@@ -385,7 +385,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
     Public ReadOnly Property AgeTo_Visible As Boolean
         Get
             ' Check Visibility Level One (Developer)
-            Dim CheckLevelOne As TortenixCoreEnums.CheckVisibilityEnum = UserCodeCheckVisibility(FieldName:="AgeTo")
+            Dim CheckLevelOne As TortenixCoreEnums.CheckVisibilityEnum = UserCodeCheckVisibility("AgeTo")
             If CheckLevelOne = TortenixCoreEnums.CheckVisibilityEnum.Hide Then
                 Return False
             ElseIf CheckLevelOne = TortenixCoreEnums.CheckVisibilityEnum.Show Then
@@ -402,7 +402,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
 
     Public ReadOnly Property AgeTo_ToolTip As String
         Get
-            Dim Dsc As String = UserDefinedToolTip(FieldName:="AgeTo")
+            Dim Dsc As String = UserDefinedToolTip("AgeTo")
             If Dsc = "" Then
                 Return XperiosLanguage.GetLanguageString(strID:="AgeTo_ToolTip", DefaultVal:="Enter Age To")
             End If
@@ -450,7 +450,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
     Public ReadOnly Property Audience_Label As String
         Get
             Dim Dsc As String = ""
-            If UserGetLabelDsc(FieldName:="Audience", Dsc:=Dsc) = False Then
+            If UserGetLabelDsc("Audience", Dsc) = False Then
                 Return XperiosLanguage.GetLanguageString(strID:="Audience", DefaultVal:="Audience")
             End If
             Return Dsc
@@ -460,7 +460,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
     Public ReadOnly Property Audience_Visible As Boolean
         Get
             ' Check Visibility Level One (Developer)
-            Dim CheckLevelOne As TortenixCoreEnums.CheckVisibilityEnum = UserCodeCheckVisibility(FieldName:="Audience")
+            Dim CheckLevelOne As TortenixCoreEnums.CheckVisibilityEnum = UserCodeCheckVisibility("Audience")
             If CheckLevelOne = TortenixCoreEnums.CheckVisibilityEnum.Hide Then
                 Return False
             ElseIf CheckLevelOne = TortenixCoreEnums.CheckVisibilityEnum.Show Then
@@ -484,7 +484,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
 
     Public ReadOnly Property Audience_ToolTip As String
         Get
-            Dim Dsc As String = UserDefinedToolTip(FieldName:="Audience")
+            Dim Dsc As String = UserDefinedToolTip("Audience")
             If Dsc = "" Then
                 Return XperiosLanguage.GetLanguageString(strID:="Audience_ToolTip", DefaultVal:="Enter Audience")
             End If
@@ -529,7 +529,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
     Public ReadOnly Property ContactName_Label As String
         Get
             Dim Dsc As String = ""
-            If UserGetLabelDsc(FieldName:="ContactName", Dsc:=Dsc) = False Then
+            If UserGetLabelDsc("ContactName", Dsc) = False Then
                 Return XperiosLanguage.GetLanguageString(strID:="ContactName", DefaultVal:="Contact Name")
             End If
             Return Dsc
@@ -539,7 +539,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
     Public ReadOnly Property ContactName_Visible As Boolean
         Get
             ' Check Visibility Level One (Developer)
-            Dim CheckLevelOne As TortenixCoreEnums.CheckVisibilityEnum = UserCodeCheckVisibility(FieldName:="ContactName")
+            Dim CheckLevelOne As TortenixCoreEnums.CheckVisibilityEnum = UserCodeCheckVisibility("ContactName")
             If CheckLevelOne = TortenixCoreEnums.CheckVisibilityEnum.Hide Then
                 Return False
             ElseIf CheckLevelOne = TortenixCoreEnums.CheckVisibilityEnum.Show Then
@@ -562,7 +562,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
 
     Public ReadOnly Property ContactName_ToolTip As String
         Get
-            Dim Dsc As String = UserDefinedToolTip(FieldName:="ContactName")
+            Dim Dsc As String = UserDefinedToolTip("ContactName")
             If Dsc = "" Then
                 Return XperiosLanguage.GetLanguageString(strID:="ContactName_ToolTip", DefaultVal:="Enter Contact Name")
             End If
@@ -606,7 +606,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
     Public ReadOnly Property FullDsc_Label As String
         Get
             Dim Dsc As String = ""
-            If UserGetLabelDsc(FieldName:="FullDsc", Dsc:=Dsc) = False Then
+            If UserGetLabelDsc("FullDsc", Dsc) = False Then
                 Return XperiosLanguage.GetLanguageString(strID:="FullDsc", DefaultVal:="Full")
             End If
             Return Dsc
@@ -616,7 +616,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
     Public ReadOnly Property FullDsc_Visible As Boolean
         Get
             ' Check Visibility Level One (Developer)
-            Dim CheckLevelOne As TortenixCoreEnums.CheckVisibilityEnum = UserCodeCheckVisibility(FieldName:="FullDsc")
+            Dim CheckLevelOne As TortenixCoreEnums.CheckVisibilityEnum = UserCodeCheckVisibility("FullDsc")
             If CheckLevelOne = TortenixCoreEnums.CheckVisibilityEnum.Hide Then
                 Return False
             ElseIf CheckLevelOne = TortenixCoreEnums.CheckVisibilityEnum.Show Then
@@ -639,7 +639,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
 
     Public ReadOnly Property FullDsc_ToolTip As String
         Get
-            Dim Dsc As String = UserDefinedToolTip(FieldName:="FullDsc")
+            Dim Dsc As String = UserDefinedToolTip("FullDsc")
             If Dsc = "" Then
                 Return XperiosLanguage.GetLanguageString(strID:="FullDsc_ToolTip", DefaultVal:="Enter Full")
             End If
@@ -684,7 +684,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
     Public ReadOnly Property GroupDsc_Label As String
         Get
             Dim Dsc As String = ""
-            If UserGetLabelDsc(FieldName:="GroupDsc", Dsc:=Dsc) = False Then
+            If UserGetLabelDsc("GroupDsc", Dsc) = False Then
                 Return XperiosLanguage.GetLanguageString(strID:="GroupDsc", DefaultVal:="Group")
             End If
             Return Dsc
@@ -694,7 +694,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
     Public ReadOnly Property GroupDsc_Visible As Boolean
         Get
             ' Check Visibility Level One (Developer)
-            Dim CheckLevelOne As TortenixCoreEnums.CheckVisibilityEnum = UserCodeCheckVisibility(FieldName:="GroupDsc")
+            Dim CheckLevelOne As TortenixCoreEnums.CheckVisibilityEnum = UserCodeCheckVisibility("GroupDsc")
             If CheckLevelOne = TortenixCoreEnums.CheckVisibilityEnum.Hide Then
                 Return False
             ElseIf CheckLevelOne = TortenixCoreEnums.CheckVisibilityEnum.Show Then
@@ -718,7 +718,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
 
     Public ReadOnly Property GroupDsc_ToolTip As String
         Get
-            Dim Dsc As String = UserDefinedToolTip(FieldName:="GroupDsc")
+            Dim Dsc As String = UserDefinedToolTip("GroupDsc")
             If Dsc = "" Then
                 Return XperiosLanguage.GetLanguageString(strID:="GroupDsc_ToolTip", DefaultVal:="Enter Group")
             End If
@@ -765,7 +765,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
     Public ReadOnly Property GroupID_Label As String
         Get
             Dim Dsc As String = ""
-            If UserGetLabelDsc(FieldName:="GroupID", Dsc:=Dsc) = False Then
+            If UserGetLabelDsc("GroupID", Dsc) = False Then
                 Return XperiosLanguage.GetLanguageString(strID:="GroupID", DefaultVal:="Group ID")
             End If
             Return Dsc
@@ -775,7 +775,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
     Public ReadOnly Property GroupID_Visible As Boolean
         Get
             ' Check Visibility Level One (Developer)
-            Dim CheckLevelOne As TortenixCoreEnums.CheckVisibilityEnum = UserCodeCheckVisibility(FieldName:="GroupID")
+            Dim CheckLevelOne As TortenixCoreEnums.CheckVisibilityEnum = UserCodeCheckVisibility("GroupID")
             If CheckLevelOne = TortenixCoreEnums.CheckVisibilityEnum.Hide Then
                 Return False
             ElseIf CheckLevelOne = TortenixCoreEnums.CheckVisibilityEnum.Show Then
@@ -794,7 +794,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
 
     Public ReadOnly Property GroupID_ToolTip As String
         Get
-            Dim Dsc As String = UserDefinedToolTip(FieldName:="GroupID")
+            Dim Dsc As String = UserDefinedToolTip("GroupID")
             If Dsc = "" Then
                 Return XperiosLanguage.GetLanguageString(strID:="GroupID_ToolTip", DefaultVal:="Enter Group ID")
             End If
@@ -838,7 +838,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
     Public ReadOnly Property MinimumRequirements_Label As String
         Get
             Dim Dsc As String = ""
-            If UserGetLabelDsc(FieldName:="MinimumRequirements", Dsc:=Dsc) = False Then
+            If UserGetLabelDsc("MinimumRequirements", Dsc) = False Then
                 Return XperiosLanguage.GetLanguageString(strID:="MinimumRequirements", DefaultVal:="Minimum Requirements")
             End If
             Return Dsc
@@ -848,7 +848,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
     Public ReadOnly Property MinimumRequirements_Visible As Boolean
         Get
             ' Check Visibility Level One (Developer)
-            Dim CheckLevelOne As TortenixCoreEnums.CheckVisibilityEnum = UserCodeCheckVisibility(FieldName:="MinimumRequirements")
+            Dim CheckLevelOne As TortenixCoreEnums.CheckVisibilityEnum = UserCodeCheckVisibility("MinimumRequirements")
             If CheckLevelOne = TortenixCoreEnums.CheckVisibilityEnum.Hide Then
                 Return False
             ElseIf CheckLevelOne = TortenixCoreEnums.CheckVisibilityEnum.Show Then
@@ -871,7 +871,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
 
     Public ReadOnly Property MinimumRequirements_ToolTip As String
         Get
-            Dim Dsc As String = UserDefinedToolTip(FieldName:="MinimumRequirements")
+            Dim Dsc As String = UserDefinedToolTip("MinimumRequirements")
             If Dsc = "" Then
                 Return XperiosLanguage.GetLanguageString(strID:="MinimumRequirements_ToolTip", DefaultVal:="Enter Minimum Requirements")
             End If
@@ -916,7 +916,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
     Public ReadOnly Property ServiceType_Label As String
         Get
             Dim Dsc As String = ""
-            If UserGetLabelDsc(FieldName:="ServiceType", Dsc:=Dsc) = False Then
+            If UserGetLabelDsc("ServiceType", Dsc) = False Then
                 Return XperiosLanguage.GetLanguageString(strID:="ServiceType", DefaultVal:="Service Type")
             End If
             Return Dsc
@@ -926,7 +926,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
     Public ReadOnly Property ServiceType_Visible As Boolean
         Get
             ' Check Visibility Level One (Developer)
-            Dim CheckLevelOne As TortenixCoreEnums.CheckVisibilityEnum = UserCodeCheckVisibility(FieldName:="ServiceType")
+            Dim CheckLevelOne As TortenixCoreEnums.CheckVisibilityEnum = UserCodeCheckVisibility("ServiceType")
             If CheckLevelOne = TortenixCoreEnums.CheckVisibilityEnum.Hide Then
                 Return False
             ElseIf CheckLevelOne = TortenixCoreEnums.CheckVisibilityEnum.Show Then
@@ -945,7 +945,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
 
     Public ReadOnly Property ServiceType_ToolTip As String
         Get
-            Dim Dsc As String = UserDefinedToolTip(FieldName:="ServiceType")
+            Dim Dsc As String = UserDefinedToolTip("ServiceType")
             If Dsc = "" Then
                 Return XperiosLanguage.GetLanguageString(strID:="ServiceType_ToolTip", DefaultVal:="Enter Service Type")
             End If

@@ -43,7 +43,7 @@ Partial Public Class HireViewModel
 
             ' If the hook gives no label, the text comes from the language table under the key
             ' "LastPaymentReminder". The English string is the fallback.
-            If UserGetLabelDsc("Debtor_LastPaymentReminder", labelDsc:=labelDsc) = False Then
+            If UserGetLabelDsc("Debtor_LastPaymentReminder", labelDsc) = False Then
                 labelDsc = XperiosLanguage.GetLanguageString("LastPaymentReminder", "Last Payment Reminder")
             End If
 
@@ -109,7 +109,7 @@ Partial Public Class HireViewModel
         Get
             Dim labelDsc As String = ""
 
-            If UserGetLabelDsc("Debtor_OutstandingBalance", labelDsc:=labelDsc) = False Then
+            If UserGetLabelDsc("Debtor_OutstandingBalance", labelDsc) = False Then
                 labelDsc = XperiosLanguage.GetLanguageString("OutstandingBalance", "Outstanding Balance")
             End If
 
@@ -169,7 +169,7 @@ Partial Public Class HireViewModel
         Get
             Dim labelDsc As String = ""
 
-            If UserGetLabelDsc("Debtor_ScheduledPayments", labelDsc:=labelDsc) = False Then
+            If UserGetLabelDsc("Debtor_ScheduledPayments", labelDsc) = False Then
                 labelDsc = XperiosLanguage.GetLanguageString("ScheduledPayments", "Scheduled Payments")
             End If
 
@@ -233,7 +233,7 @@ Partial Public Class HireViewModel
         Get
             Dim labelDsc As String = ""
 
-            If UserGetLabelDsc("Debtor_LastInvoiceDate", labelDsc:=labelDsc) = False Then
+            If UserGetLabelDsc("Debtor_LastInvoiceDate", labelDsc) = False Then
                 labelDsc = XperiosLanguage.GetLanguageString("LastInvoiceDate", "Last Invoice Date")
             End If
 
@@ -293,7 +293,7 @@ Partial Public Class HireViewModel
         Get
             Dim labelDsc As String = ""
 
-            If UserGetLabelDsc("Debtor_LastPaymentDate", labelDsc:=labelDsc) = False Then
+            If UserGetLabelDsc("Debtor_LastPaymentDate", labelDsc) = False Then
                 labelDsc = XperiosLanguage.GetLanguageString("LastPaymentDate", "Last Payment Date")
             End If
 
@@ -378,7 +378,7 @@ Partial Public Class HireViewModel
         Get
             Dim labelDsc As String = ""
 
-            If UserGetLabelDsc("Debtor_LastCardPaymentStatus", labelDsc:=labelDsc) = False Then
+            If UserGetLabelDsc("Debtor_LastCardPaymentStatus", labelDsc) = False Then
                 labelDsc = XperiosLanguage.GetLanguageString("LastCardPaymentStatus", "Last Card Payment Status")
             End If
 
@@ -516,7 +516,7 @@ Partial Public Class HireViewModel
         Get
             Dim labelDsc As String = ""
 
-            If UserGetLabelDsc("Debtor_ContactName", labelDsc:=labelDsc) = False Then
+            If UserGetLabelDsc("Debtor_ContactName", labelDsc) = False Then
                 labelDsc = XperiosLanguage.GetLanguageString("ContactName", "Contact Name")
             End If
 
@@ -566,7 +566,7 @@ Partial Public Class HireViewModel
         Get
             Dim labelDsc As String = ""
 
-            If UserGetLabelDsc("Debtor_Individual", labelDsc:=labelDsc) = False Then
+            If UserGetLabelDsc("Debtor_Individual", labelDsc) = False Then
                 labelDsc = XperiosLanguage.GetLanguageString("Individual", "Individual")
             End If
 
@@ -605,7 +605,7 @@ Partial Public Class HireViewModel
         Get
             Dim labelDsc As String = ""
 
-            If UserGetLabelDsc("Debtor_ContactCategory", labelDsc:=labelDsc) = False Then
+            If UserGetLabelDsc("Debtor_ContactCategory", labelDsc) = False Then
                 labelDsc = XperiosLanguage.GetLanguageString("ContactCategory", "Contact Category")
             End If
 
@@ -653,7 +653,7 @@ Partial Public Class HireViewModel
         Get
             Dim labelDsc As String = ""
 
-            If UserGetLabelDsc("Debtor_Title", labelDsc:=labelDsc) = False Then
+            If UserGetLabelDsc("Debtor_Title", labelDsc) = False Then
                 labelDsc = XperiosLanguage.GetLanguageString("Title", "Title")
             End If
 
@@ -701,7 +701,7 @@ Partial Public Class HireViewModel
         Get
             Dim labelDsc As String = ""
 
-            If UserGetLabelDsc("Debtor_FirstName", labelDsc:=labelDsc) = False Then
+            If UserGetLabelDsc("Debtor_FirstName", labelDsc) = False Then
                 labelDsc = XperiosLanguage.GetLanguageString("FirstName", "First Name")
             End If
 
@@ -747,7 +747,7 @@ Partial Public Class HireViewModel
         Get
             Dim labelDsc As String = ""
 
-            If UserGetLabelDsc("Debtor_LastName", labelDsc:=labelDsc) = False Then
+            If UserGetLabelDsc("Debtor_LastName", labelDsc) = False Then
                 labelDsc = XperiosLanguage.GetLanguageString("LastName", "Last Name")
             End If
 
@@ -793,7 +793,7 @@ Partial Public Class HireViewModel
         Get
             Dim labelDsc As String = ""
 
-            If UserGetLabelDsc("Debtor_AddressLine1", labelDsc:=labelDsc) = False Then
+            If UserGetLabelDsc("Debtor_AddressLine1", labelDsc) = False Then
                 labelDsc = XperiosLanguage.GetLanguageString("AddressLine1", "Address Line 1")
             End If
 
@@ -839,7 +839,7 @@ Partial Public Class HireViewModel
         Get
             Dim labelDsc As String = ""
 
-            If UserGetLabelDsc("Debtor_AddressLine2", labelDsc:=labelDsc) = False Then
+            If UserGetLabelDsc("Debtor_AddressLine2", labelDsc) = False Then
                 labelDsc = XperiosLanguage.GetLanguageString("AddressLine2", "Address Line 2")
             End If
 
@@ -887,7 +887,7 @@ Partial Public Class HireViewModel
 
             ' If the hook gives no label, the language key "Town" is tried before the English
             ' fallback.
-            If UserGetLabelDsc("Debtor_Town", labelDsc:=labelDsc) = False Then
+            If UserGetLabelDsc("Debtor_Town", labelDsc) = False Then
                 labelDsc = XperiosLanguage.GetLanguageString("Town", "Town")
             End If
 

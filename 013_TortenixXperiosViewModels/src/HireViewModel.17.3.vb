@@ -14,7 +14,7 @@ Partial Public Class HireViewModel
             ' returns False, the language lookup supplies the label and uses the second argument
             ' as its default text.
             If UserGetLabelDsc("Term1InvoiceLineID_MultiDiscountType", outstring) = False Then
-                outstring = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("MultiDiscountType", "Multi Discount Type")
+                outstring = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("MultiDiscountType", "Multi Discount Type")
             End If
             Return outstring
         End Get
@@ -74,7 +74,7 @@ Partial Public Class HireViewModel
         Get
             Dim outstring As String = ""
             If UserGetLabelDsc("Term1InvoiceLineID_MultiDiscountValue", outstring) = False Then
-                outstring = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("MultiDiscountValue", "Multi Discount Value")
+                outstring = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("MultiDiscountValue", "Multi Discount Value")
             End If
             Return outstring
         End Get
@@ -126,7 +126,7 @@ Partial Public Class HireViewModel
         Get
             Dim outstring As String = ""
             If UserGetLabelDsc("Term1InvoiceLineID_MultiDiscount", outstring) = False Then
-                outstring = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("MultiDiscount", "Multi Discount")
+                outstring = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("MultiDiscount", "Multi Discount")
             End If
             Return outstring
         End Get
@@ -174,7 +174,7 @@ Partial Public Class HireViewModel
         Get
             Dim outstring As String = ""
             If UserGetLabelDsc("Term1InvoiceLineID_Discount", outstring) = False Then
-                outstring = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("Discount", "Discount")
+                outstring = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("Discount", "Discount")
             End If
             Return outstring
         End Get
@@ -221,7 +221,7 @@ Partial Public Class HireViewModel
         Get
             Dim outstring As String = ""
             If UserGetLabelDsc("Term1InvoiceLineID_GoodsValue", outstring) = False Then
-                outstring = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("GoodsValue", "Goods Value")
+                outstring = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("GoodsValue", "Goods Value")
             End If
             Return outstring
         End Get
@@ -271,7 +271,7 @@ Partial Public Class HireViewModel
             If UserGetLabelDsc("Term1InvoiceLineID_VATValue", outstring) = False Then
                 ' The default text here is "VATValue" with no space, unlike the spaced defaults
                 ' used for the other fields.
-                outstring = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("VATValue", "VATValue")
+                outstring = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("VATValue", "VATValue")
             End If
             Return outstring
         End Get
@@ -316,7 +316,7 @@ Partial Public Class HireViewModel
         Get
             Dim outstring As String = ""
             If UserGetLabelDsc("Term1InvoiceLineID_Narrative", outstring) = False Then
-                outstring = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("Narrative", "Narrative")
+                outstring = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("Narrative", "Narrative")
             End If
             Return outstring
         End Get
@@ -360,7 +360,7 @@ Partial Public Class HireViewModel
         Get
             Dim outstring As String = ""
             If UserGetLabelDsc("Term1InvoiceLineID_LedgerCode", outstring) = False Then
-                outstring = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("LedgerCode", "Ledger Code")
+                outstring = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("LedgerCode", "Ledger Code")
             End If
             Return outstring
         End Get
@@ -399,7 +399,7 @@ Partial Public Class HireViewModel
         Get
             Dim outstring As String = ""
             If UserGetLabelDsc("Term1InvoiceLineID_ServiceType", outstring) = False Then
-                outstring = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ServiceType", "Service Type")
+                outstring = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("ServiceType", "Service Type")
             End If
             Return outstring
         End Get
@@ -469,7 +469,7 @@ Partial Public Class HireViewModel
         Get
             Dim outstring As String = ""
             If UserGetLabelDsc("Term1InvoiceLineID_SourceType", outstring) = False Then
-                outstring = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("SourceType", "Source Type")
+                outstring = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("SourceType", "Source Type")
             End If
             Return outstring
         End Get
@@ -734,7 +734,7 @@ Partial Public Class HireViewModel
             If UserGetLabelDsc("Term1InvoiceLineID_SourceID", outstring) = False Then
                 ' The label falls back to "Source ID" through the language lookup when no user
                 ' label is defined.
-                outstring = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("SourceID", "Source ID")
+                outstring = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("SourceID", "Source ID")
             End If
             Return outstring
         End Get

@@ -343,7 +343,7 @@ Partial Public Class HireViewModel
     ''' Lookups are filtered by name, and names not handled here go to the base class. For the first
     ''' three cases a Nothing list gives Nothing.
     ''' </summary>
-    Public Overrides Function FilterLookup(Of T)(LKName As String, LKList As List(Of T)) As List(Of T)
+    Public Overrides Function FilterLookup(Of T As ILKBaseViewModel)(LKName As String, LKList As List(Of T)) As List(Of T)
         Select Case LKName
             Case NameOf(ActivityRate)
                 Return LKList?.Where(Function(a) Me.FilterActivityRate(a)).ToList()

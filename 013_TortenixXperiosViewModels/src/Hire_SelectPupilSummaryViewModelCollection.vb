@@ -23,7 +23,7 @@ Public Class Hire_SelectPupilSummaryViewModelCollection
 		DefineMenuToolBar()
 	End Sub
 
-	Public Sub New(ByVal ParentUpdateableViewModel As Core.ViewModels.IUpdateableViewModel, ByVal ParentContainerViewModel As Core.ViewModels.IContainerViewModel, Optional ByVal ParentViewModel As Core.ViewModels.IUpdateableViewModel = Nothing)
+	Public Sub New(ByVal ParentUpdateableViewModel As IUpdateableViewModel, ByVal ParentContainerViewModel As IContainerViewModel, Optional ByVal ParentViewModel As IUpdateableViewModel = Nothing)
 		MyBase.New()
 		Me.ParentUpdateableViewModel = ParentUpdateableViewModel
 

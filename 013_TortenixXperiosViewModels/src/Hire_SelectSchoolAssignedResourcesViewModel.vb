@@ -811,7 +811,7 @@ End Property
 ''' <summary>
 ''' Walks up through the parent collection. It is Nothing when the row has no collection.
 ''' </summary>
-Public Overrides ReadOnly Property ParentUpdateableViewModel As Core.ViewModels.IUpdateableViewModel
+Public Overrides ReadOnly Property ParentUpdateableViewModel As IUpdateableViewModel
   Get
   If ParentCollection Is Nothing Then
     Return Nothing
@@ -821,7 +821,7 @@ Public Overrides ReadOnly Property ParentUpdateableViewModel As Core.ViewModels.
   End Get
 End Property
 
-Public Overrides ReadOnly Property ParentContainerViewModel As Core.ViewModels.IContainerViewModel
+Public Overrides ReadOnly Property ParentContainerViewModel As IContainerViewModel
   Get
   If ParentCollection Is Nothing Then
     Return Nothing

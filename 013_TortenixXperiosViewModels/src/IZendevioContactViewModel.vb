@@ -14,4 +14,7 @@ Public Interface IZendevioContactViewModel
     Property Surname As String
     Property UserPrincipalName As String
     Property CreationType As String
+    Property Valid As Boolean
+    Property ErrorDsc As String
+    Property Email As String
 End Interface

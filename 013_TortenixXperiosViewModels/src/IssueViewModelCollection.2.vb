@@ -529,7 +529,7 @@ Partial Public Class IssueViewModelCollection
                         SelectedLKIssueSeverityViewModel = AvailableIssueSeverityLK.OrderBy(Function(x) x.IssueSeverityImportance).FirstOrDefault()
                         IssueDetail = ""
                         UploadFileList = New ObservableCollection(Of String)
-                        PasteList = New ObservableCollection(Of Clipboard.ClipboardContent)
+                        PasteList = New ObservableCollection(Of ClipboardContent)
                     Case SelectedOptionEnum.GetStarted
                         Task.Run(
                             Async Function()
@@ -545,7 +545,7 @@ Partial Public Class IssueViewModelCollection
                         IssueStage = "U"
                         NewEventDetail = ""
                         NewEventUploadFileList = New ObservableCollection(Of String)
-                        NewEventPasteList = New ObservableCollection(Of Clipboard.ClipboardContent)
+                        NewEventPasteList = New ObservableCollection(Of ClipboardContent)
                     Case SelectedOptionEnum.IssueDetail
                         ' The detail refresh runs only when SelectedIssueID matches an issue
                         ' currently in VmList.

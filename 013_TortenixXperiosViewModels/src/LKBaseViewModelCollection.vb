@@ -399,7 +399,7 @@ Public MustInherit Class LKBaseViewModelCollection
     ''' <summary>
     ''' Get or set the property that will contain the Reference column.
     ''' </summary>
-    Public Overloads Property DisplayContainerViewModel As DisplayContainerViewModel Implements ILKBaseViewModelCollection.DisplayContainerViewModel
+    Public Overloads Property DisplayContainerViewModel As DisplayContainerViewModel
         Get
             Return m_DisplayContainerViewModel
         End Get

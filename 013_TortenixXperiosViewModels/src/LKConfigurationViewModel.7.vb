@@ -1193,4 +1193,144 @@ Partial Public Class LKConfigurationViewModel
 
 #End Region
 
+#Region " Consent Settings "
+
+    Public ReadOnly Property PupilConsent1ServiceType() As Guid? Implements ILKConfigurationViewModel.PupilConsent1ServiceType
+        Get
+            If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return Nothing
+
+            Return LKConfigurationModel.PupilConsent1ServiceType
+        End Get
+    End Property
+
+    Public ReadOnly Property PupilConsent2ServiceType() As Guid? Implements ILKConfigurationViewModel.PupilConsent2ServiceType
+        Get
+            If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return Nothing
+
+            Return LKConfigurationModel.PupilConsent2ServiceType
+        End Get
+    End Property
+
+    Public ReadOnly Property PupilConsent3ServiceType() As Guid? Implements ILKConfigurationViewModel.PupilConsent3ServiceType
+        Get
+            If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return Nothing
+
+            Return LKConfigurationModel.PupilConsent3ServiceType
+        End Get
+    End Property
+
+    Public ReadOnly Property PupilConsent4ServiceType() As Guid? Implements ILKConfigurationViewModel.PupilConsent4ServiceType
+        Get
+            If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return Nothing
+
+            Return LKConfigurationModel.PupilConsent4ServiceType
+        End Get
+    End Property
+
+    Public ReadOnly Property PupilConsent5ServiceType() As Guid? Implements ILKConfigurationViewModel.PupilConsent5ServiceType
+        Get
+            If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return Nothing
+
+            Return LKConfigurationModel.PupilConsent5ServiceType
+        End Get
+    End Property
+
+    Public ReadOnly Property PupilConsent6ServiceType() As Guid? Implements ILKConfigurationViewModel.PupilConsent6ServiceType
+        Get
+            If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return Nothing
+
+            Return LKConfigurationModel.PupilConsent6ServiceType
+        End Get
+    End Property
+
+    Public ReadOnly Property PupilConsent1IncludeAdult() As Boolean Implements ILKConfigurationViewModel.PupilConsent1IncludeAdult
+        Get
+            If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return False
+
+            Return LKConfigurationModel.PupilConsent1IncludeAdult
+        End Get
+    End Property
+
+    Public ReadOnly Property PupilConsent2IncludeAdult() As Boolean Implements ILKConfigurationViewModel.PupilConsent2IncludeAdult
+        Get
+            If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return False
+
+            Return LKConfigurationModel.PupilConsent2IncludeAdult
+        End Get
+    End Property
+
+    Public ReadOnly Property PupilConsent3IncludeAdult() As Boolean Implements ILKConfigurationViewModel.PupilConsent3IncludeAdult
+        Get
+            If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return False
+
+            Return LKConfigurationModel.PupilConsent3IncludeAdult
+        End Get
+    End Property
+
+    Public ReadOnly Property PupilConsent4IncludeAdult() As Boolean Implements ILKConfigurationViewModel.PupilConsent4IncludeAdult
+        Get
+            If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return False
+
+            Return LKConfigurationModel.PupilConsent4IncludeAdult
+        End Get
+    End Property
+
+    Public ReadOnly Property PupilConsent5IncludeAdult() As Boolean Implements ILKConfigurationViewModel.PupilConsent5IncludeAdult
+        Get
+            If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return False
+
+            Return LKConfigurationModel.PupilConsent5IncludeAdult
+        End Get
+    End Property
+
+    Public ReadOnly Property PupilConsent6IncludeAdult() As Boolean Implements ILKConfigurationViewModel.PupilConsent6IncludeAdult
+        Get
+            If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return False
+
+            Return LKConfigurationModel.PupilConsent6IncludeAdult
+        End Get
+    End Property
+
+    Public ReadOnly Property MarketingPreferenceText() As String Implements ILKConfigurationViewModel.MarketingPreferenceText
+        Get
+            If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return "(MarketingPreferenceText Value)"
+
+            Return LKConfigurationModel.MarketingPreferenceText
+        End Get
+    End Property
+
+    Public ReadOnly Property RequestConsentToEmailGiven() As Boolean Implements ILKConfigurationViewModel.RequestConsentToEmailGiven
+        Get
+            If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return False
+
+            Return LKConfigurationModel.RequestConsentToEmailGiven
+        End Get
+    End Property
+
+    Public ReadOnly Property RequestConsentToSMSGiven() As Boolean Implements ILKConfigurationViewModel.RequestConsentToSMSGiven
+        Get
+            If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return False
+
+            Return LKConfigurationModel.RequestConsentToSMSGiven
+        End Get
+    End Property
+
+    Public ReadOnly Property RequestConsentToMailGiven() As Boolean Implements ILKConfigurationViewModel.RequestConsentToMailGiven
+        Get
+            If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return False
+
+            Return LKConfigurationModel.RequestConsentToMailGiven
+        End Get
+    End Property
+
+    Public ReadOnly Property RequestConsentToPhoneGiven() As Boolean Implements ILKConfigurationViewModel.RequestConsentToPhoneGiven
+        Get
+            If Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing Then Return False
+
+            Return LKConfigurationModel.RequestConsentToPhoneGiven
+        End Get
+    End Property
+
+#End Region
+
 End Class

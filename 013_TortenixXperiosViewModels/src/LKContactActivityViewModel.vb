@@ -742,7 +742,7 @@ Public Class LKContactActivityViewModel
     ''' ignored, even when it names a different record. Inside this method, ID means the
     ''' parameter, which hides the ID property.
     ''' </summary>
-    Public Async Function EnsureItemLoadedAsync(ID As Guid) As Task(Of ServerReplyContext) Implements ILKContactActivityViewModel.EnsureItemLoadedAsync
+    Public Async Function EnsureItemLoadedAsync(ID As Guid) As Task(Of ServerReplyContext)
         If Me.LKContactActivityModel Is Nothing Then
             Dim sr = Await New ContactActivityProxy().ContactActivityLookupItemAsync(ID)
             ' On failure the held model stays Nothing, so every field keeps returning its

@@ -9,7 +9,7 @@ Imports Tortenix.Xperios.Shared.ViewModels
 ''' and the user settings may override each of them.
 ''' </summary>
 Public Class LKTableViewModel
-    Inherits Core.ViewModels.LKBaseViewModel
+    Inherits LKBaseViewModel
     Implements ILKTableViewModel
 
 

@@ -5,7 +5,7 @@ Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Shared.ViewModels
 
 Public Class LKTableViewModelCollection
-    Inherits Core.ViewModels.LKBaseViewModelCollection
+    Inherits LKBaseViewModelCollection
 
     Public Overloads ReadOnly Property VMFilteredLK As IEnumerable(Of LKTableViewModel)
         Get

@@ -3,7 +3,7 @@ Imports Tortenix.Core.ViewModels
 Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.DataProxy
 Imports System.Threading
-Imports Tortenix.Xperios.Shared.ViewModels.XperiosLanguage
+Imports Tortenix.Xperios.ViewModels.XperiosLanguage
 
 
 Public Class NoteOfInterest_SelectByContactIDViewModel

@@ -15,7 +15,7 @@ Public Class PaymentSchedule_SelectDuePaymentsViewModel
         InitialiseViewModel()
     End Sub
 
-    Public Overrides ReadOnly Property RootViewModel() As ViewModels.IUpdateableViewModel
+    Public Overrides ReadOnly Property RootViewModel() As IUpdateableViewModel
         Get
             Return ParentCollection?.RootViewModel
         End Get

@@ -6,7 +6,7 @@ Imports Xperios.Responsive.Shared.ViewComponents
 
 Partial Public Class ProspectusItemViewModel
     Inherits ListModifyItemBaseViewModel
-    Implements ViewComponents.IDragAndDropCollectionViewModel
+    Implements IDragAndDropCollectionViewModel
 
 #Region "Teacher"
 

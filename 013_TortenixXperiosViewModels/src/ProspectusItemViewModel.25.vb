@@ -30,7 +30,7 @@ Partial Public Class ProspectusItemViewModel
        ''' <param name="LKName">The name of the Lookup List object.</param>
        ''' <param name="LKList">The Lookup List object.</param>
        ''' <returns>The filtered Lookup List object.</returns>
-       Public Overrides Function FilterLookup(Of T)(LKName As String, LKList As List(Of T)) As List(Of T)
+       Public Overrides Function FilterLookup(Of T As ILKBaseViewModel)(LKName As String, LKList As List(Of T)) As List(Of T)
 
            ' For "ServiceType" every branch drops archived entries, and each list item must
            ' implement ILKServiceTypeViewModel or the cast throws. Venue-based prospectuses are
@@ -116,7 +116,7 @@ Partial Public Class ProspectusItemViewModel
        ''' <summary>
        ''' The <c>DropCommand</c> command is used on Drop of an object indicating that we want to make the dragged object 'Drop' on the current object or position in the ViewModelCollection.
        ''' </summary>
-       Public ReadOnly Property DropCommandCommand As Object Implements IDragAndDropCollectionViewModel.DropCommand
+       Public ReadOnly Property DropCommandCommand As Object Implements IDragAndDropCollectionViewModel.DropCommandCommand
            Get
                ' The command is created once, on first access, and reused after that.
                If m_DropCommandCommand Is Nothing Then
@@ -138,7 +138,7 @@ Partial Public Class ProspectusItemViewModel
        ''' <summary>
        ''' The <c>CanExecute</c> method returns a boolean results determining if a given process can be executed.
        ''' </summary>
-       Public Function DropCanExecute(DropDetail As DropDetail) As Boolean Implements IDragAndDropCollectionViewModel.CanExecute
+       Public Function DropCanExecute(DropDetail As DropDetail) As Boolean
            ' A drop is accepted whatever its detail.
            Return True
        End Function

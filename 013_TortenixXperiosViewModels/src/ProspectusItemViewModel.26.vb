@@ -67,7 +67,7 @@ Partial Public Class ProspectusItemViewModel
         Return New ServerReplyContext
     End Function
 
-    Public Async Function DropExecuteAsync(DropDetail As DropDetail) As Task Implements IDragAndDropCollectionViewModel.DropExecuteAsync
+    Public Async Function DropExecuteAsync(DropDetail As DropDetail) As Task
         Dim sourceList = TryCast(DropDetail.SourceParent, ProspectusItemSubjectViewModel)
         'Get the lookup item first
         Dim virtualLookup = Await ProspectusItemSubjectViewModelCollection.GetLookupBySourceListChildAsync(ProspectusItem,
@@ -75,7 +75,7 @@ Partial Public Class ProspectusItemViewModel
         MoveListItem(Me.ProspectusItemSubjectViewModelCollection, Me.ProspectusItemSubjectUnallocatedList, DropDetail)
 
     End Function
-    Public Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext) Implements IDragAndDropCollectionViewModel.EnsureItemLoadedAsync
+    Public Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
         If Not ItemModel Is Nothing Then Return New ServerReplyContext
         Dim getReply = Await GetItemAsync
         Return getReply

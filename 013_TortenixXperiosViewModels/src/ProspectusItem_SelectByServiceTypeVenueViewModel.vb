@@ -1,7 +1,7 @@
 Imports Tortenix.Core
 Imports Tortenix.Core.ViewModels
 Imports Tortenix.Xperios.Models
-Imports Tortenix.Xperios.Shared.ViewModels.XperiosLanguage
+Imports Tortenix.Xperios.ViewModels.XperiosLanguage
 
 ''' <summary>
 ''' Row view model over one ProspectusItem_SelectByServiceTypeVenueModel inside a

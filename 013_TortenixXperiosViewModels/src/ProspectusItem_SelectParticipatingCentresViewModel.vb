@@ -6,7 +6,7 @@ Imports Tortenix.Core
 ''' when it is built attached, so callers never add rows by hand.
 ''' </summary>
 Public Class ProspectusItem_SelectParticipatingCentresViewModelCollection
-  Inherits Core.ViewModels.ListBaseViewModelCollection(Of ProspectusItem_SelectParticipatingCentresViewModel)
+  Inherits ListBaseViewModelCollection(Of ProspectusItem_SelectParticipatingCentresViewModel)
 
   Sub New()
 
@@ -15,7 +15,7 @@ Public Class ProspectusItem_SelectParticipatingCentresViewModelCollection
   ''' Constructor for a top-level list: there is no updateable parent, and the list is not marked as
   ''' a dependency.
   ''' </summary>
-  Sub New(ByVal ParentContainerViewModel As Core.ViewModels.IContainerViewModel)
+  Sub New(ByVal ParentContainerViewModel As IContainerViewModel)
     Me.ParentUpdateableViewModel = Nothing
     Me.ParentViewModel = Nothing
 
@@ -27,9 +27,9 @@ Public Class ProspectusItem_SelectParticipatingCentresViewModelCollection
 
   End Sub
 
-  Sub New(ParentUpdateableViewModel As Core.ViewModels.IUpdateableViewModel,
-          ParentContainerViewModel As Core.ViewModels.IContainerViewModel,
-          Optional ParentViewModel As Core.ViewModels.IUpdateableViewModel = Nothing)
+  Sub New(ParentUpdateableViewModel As IUpdateableViewModel,
+          ParentContainerViewModel As IContainerViewModel,
+          Optional ParentViewModel As IUpdateableViewModel = Nothing)
     Me.ParentUpdateableViewModel = ParentUpdateableViewModel
 
     ' When no separate parent is given, the updateable parent also serves as ParentViewModel.
@@ -84,7 +84,7 @@ Public Class ProspectusItem_SelectParticipatingCentresViewModelCollection
 End Class
 
 Public Class ProspectusItem_SelectParticipatingCentresViewModel
-  Inherits Core.ViewModels.ListItemBaseViewModel
+  Inherits ListItemBaseViewModel
 
   Public ReadOnly Property ParentCollection() As ProspectusItem_SelectParticipatingCentresViewModelCollection
     Get
@@ -144,18 +144,18 @@ Public Class ProspectusItem_SelectParticipatingCentresViewModel
     Get
       Dim Dsc As String = ""
       If (Me.UserGetLabelDsc("ContactID", Dsc) = True) Then Return Dsc
-      Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ContactID", "Contact ID")
+      Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("ContactID", "Contact ID")
     End Get
   End Property
 
   Public ReadOnly Property ContactID_Visible() As Boolean
     Get
       Select Case Me.UserCodeCheckVisibility("ContactID")
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.DefaultHidden
+        Case TortenixCoreEnums.CheckVisibilityEnum.DefaultHidden
           Return False
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.DefaultVisible
+        Case TortenixCoreEnums.CheckVisibilityEnum.DefaultVisible
           Return True
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.DefaultNotEmpty
+        Case TortenixCoreEnums.CheckVisibilityEnum.DefaultNotEmpty
           Dim vm As Core.ViewModels.TortenixCoreEnums.ViewModeEnum = Me.ViewMode
           Return True ' or False if it should be hidden when empty
       End Select
@@ -207,20 +207,20 @@ Public Class ProspectusItem_SelectParticipatingCentresViewModel
     Get
       Dim Dsc As String = ""
       If (Me.UserGetLabelDsc("ContactName", Dsc) = True) Then Return Dsc
-      Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ContactName", "Contact Name")
+      Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("ContactName", "Contact Name")
     End Get
   End Property
 
   Public ReadOnly Property ContactName_Visible() As Boolean
     Get
       Select Case Me.UserCodeCheckVisibility("ContactName")
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.DefaultHidden
+        Case TortenixCoreEnums.CheckVisibilityEnum.DefaultHidden
           Return False
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.DefaultVisible
+        Case TortenixCoreEnums.CheckVisibilityEnum.DefaultVisible
           Return True
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.DefaultNotEmpty
+        Case TortenixCoreEnums.CheckVisibilityEnum.DefaultNotEmpty
           Dim vm As Core.ViewModels.TortenixCoreEnums.ViewModeEnum = Me.ViewMode
-          If (vm = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View) Then
+          If (vm = TortenixCoreEnums.ViewModeEnum.View) Then
             ' In VB, Nothing = "" is True, so a row with no name is hidden in View mode as well as
             ' a row with an empty name.
             If (ContactName = "") Then Return False
@@ -275,7 +275,7 @@ Public Class ProspectusItem_SelectParticipatingCentresViewModel
     Get
       Dim Dsc As String = ""
       If (Me.UserGetLabelDsc("ProspectusCount", Dsc) = True) Then Return Dsc
-      Return Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ProspectusCount", "Prospectus Count")
+      Return Xperios.ViewModels.XperiosLanguage.GetLanguageString("ProspectusCount", "Prospectus Count")
     End Get
   End Property
 
@@ -302,13 +302,13 @@ Public Class ProspectusItem_SelectParticipatingCentresViewModel
   Public ReadOnly Property ProspectusCount_Visible() As Boolean
     Get
       Select Case Me.UserCodeCheckVisibility("ProspectusCount")
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.DefaultHidden
+        Case TortenixCoreEnums.CheckVisibilityEnum.DefaultHidden
           Return False
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.DefaultVisible
+        Case TortenixCoreEnums.CheckVisibilityEnum.DefaultVisible
           Return True
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.DefaultNotEmpty
+        Case TortenixCoreEnums.CheckVisibilityEnum.DefaultNotEmpty
           Dim vm As Core.ViewModels.TortenixCoreEnums.ViewModeEnum = Me.ViewMode
-          If (vm = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View) Then
+          If (vm = TortenixCoreEnums.ViewModeEnum.View) Then
             ' With a count of Nothing the comparison yields Nothing, which If treats as False. A
             ' missing count therefore stays visible, and only an explicit 0 hides the field in
             ' View mode.
@@ -336,7 +336,7 @@ Public Class ProspectusItem_SelectParticipatingCentresViewModel
   ''' <summary>
   ''' Get the ParentViewModel, if setup, for zendevio to get parent data
   ''' </summary>
-  Public ReadOnly Property ParentUpdateableViewModel() As Core.ViewModels.IUpdateableViewModel
+  Public ReadOnly Property ParentUpdateableViewModel() As IUpdateableViewModel
     Get
       ' In design mode the row has no parent collection, so this returns Nothing there.
       If (Me.ParentCollection Is Nothing) Then Return Nothing
@@ -347,7 +347,7 @@ Public Class ProspectusItem_SelectParticipatingCentresViewModel
   ''' <summary>
   ''' Get the ViewModel on which the ItemModel Resides
   ''' </summary>
-  Public ReadOnly Property ParentContainerViewModel() As Core.ViewModels.IContainerViewModel
+  Public ReadOnly Property ParentContainerViewModel() As IContainerViewModel
     Get
       If (Me.ParentCollection Is Nothing) Then Return Nothing
       Return Me.ParentCollection.ParentContainerViewModel

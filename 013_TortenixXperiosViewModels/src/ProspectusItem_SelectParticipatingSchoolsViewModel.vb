@@ -10,7 +10,7 @@ Public Class ProspectusItem_SelectParticipatingSchoolsViewModelCollection
   Public Sub New()
   End Sub
 
-  Public Sub New(ByVal ParentContainerViewModel As Core.ViewModels.IContainerViewModel)
+  Public Sub New(ByVal ParentContainerViewModel As IContainerViewModel)
     ' Without an updateable parent, rows in this collection report Nothing for
     ' ParentUpdateableViewModel.
     ParentUpdateableViewModel = Nothing
@@ -21,7 +21,7 @@ Public Class ProspectusItem_SelectParticipatingSchoolsViewModelCollection
     DefineMenuToolBar()
   End Sub
 
-  Public Sub New(ByVal ParentUpdateableViewModel As Core.ViewModels.IUpdateableViewModel, ByVal ParentContainerViewModel As Core.ViewModels.IContainerViewModel, Optional ByVal ParentViewModel As Core.ViewModels.IUpdateableViewModel = Nothing)
+  Public Sub New(ByVal ParentUpdateableViewModel As IUpdateableViewModel, ByVal ParentContainerViewModel As IContainerViewModel, Optional ByVal ParentViewModel As IUpdateableViewModel = Nothing)
     Me.ParentUpdateableViewModel = ParentUpdateableViewModel
     ' With no separate ParentViewModel, the updateable parent serves as both.
     If ParentViewModel Is Nothing Then
@@ -292,14 +292,14 @@ Public Class ProspectusItem_SelectParticipatingSchoolsViewModel
 
 #End Region
 
-  Public ReadOnly Property ParentUpdateableViewModel() As Core.ViewModels.IUpdateableViewModel
+  Public ReadOnly Property ParentUpdateableViewModel() As IUpdateableViewModel
     Get
       ' Returns Nothing for a row built without a parent collection, such as in design mode.
       If ParentCollection Is Nothing Then Return Nothing
       Return ParentCollection.ParentUpdateableViewModel
     End Get
   End Property
-  Public ReadOnly Property ParentContainerViewModel() As Core.ViewModels.IContainerViewModel
+  Public ReadOnly Property ParentContainerViewModel() As IContainerViewModel
     Get
       If ParentCollection Is Nothing Then Return Nothing
       Return ParentCollection.ParentContainerViewModel

@@ -8,7 +8,7 @@ Partial Public Class PupilActivityViewModelCollection
     Inherits ListBaseViewModelCollection(Of IPupilActivityViewModel)
     Implements IPupilActivityViewModelCollection,
                IActivityClientViewModel,
-               Core.IExcelViewModel
+               IExcelViewModel
 
 #Region "Private Methods"
 

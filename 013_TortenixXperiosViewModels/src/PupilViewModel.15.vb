@@ -18,7 +18,7 @@ Partial Public Class PupilViewModel
                 Me.PupilActivityViewModelCollection.ShowDebtor = True
                 Me.PupilActivityViewModelCollection.ShowPupil = False
                 Me.PupilActivityViewModelCollection.ShowAcademicYearFilter = True
-                Me.PupilActivityViewModelCollection.FilterBy = PupilActivityCollectionViewModel.FilterByEnum.FilterByPupil
+                Me.PupilActivityViewModelCollection.FilterBy = PupilActivityViewModelCollection.FilterByEnum.FilterByPupil
                 ' The filter is set on every visit so the list shows only this pupil.
                 Me.PupilActivityViewModelCollection.FilteredKey = Me.PupilID
 

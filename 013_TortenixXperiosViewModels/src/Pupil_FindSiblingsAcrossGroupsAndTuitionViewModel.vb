@@ -9,7 +9,7 @@ Imports Tortenix.Xperios.Shared.ViewModels
 ''' label, visibility and tooltip companions that user settings can override.
 ''' </summary>
 Public Class Pupil_FindSiblingsAcrossGroupsAndTuitionViewModel
-    Inherits Core.ViewModels.ListItemBaseViewModel
+    Inherits ListItemBaseViewModel
 
 #Region "Strongly Typed Properties and function for conveniance and the XAML Designer"
 
@@ -420,7 +420,7 @@ Public Class Pupil_FindSiblingsAcrossGroupsAndTuitionViewModel
     ''' Parents are read through the parent collection. They are Nothing when there is none, as
     ''' in design mode.
     ''' </summary>
-    Public ReadOnly Property ParentUpdateableViewModel As Core.ViewModels.IUpdateableViewModel
+    Public ReadOnly Property ParentUpdateableViewModel As IUpdateableViewModel
         Get
             If Me.ParentCollection Is Nothing Then
                 Return Nothing
@@ -430,7 +430,7 @@ Public Class Pupil_FindSiblingsAcrossGroupsAndTuitionViewModel
         End Get
     End Property
 
-    Public ReadOnly Property ParentContainerViewModel As Core.ViewModels.IContainerViewModel
+    Public ReadOnly Property ParentContainerViewModel As IContainerViewModel
         Get
             If Me.ParentCollection Is Nothing Then
                 Return Nothing

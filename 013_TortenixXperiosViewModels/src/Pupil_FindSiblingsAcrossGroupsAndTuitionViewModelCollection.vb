@@ -15,7 +15,7 @@ Public Class Pupil_FindSiblingsAcrossGroupsAndTuitionViewModelCollection
 
 #Region "Custom Constructors"
 
-    Sub New(ParentContainerViewModel As Core.ViewModels.IContainerViewModel)
+    Sub New(ParentContainerViewModel As IContainerViewModel)
 
         'Runtime Parents can only be set once
         ParentUpdateableViewModel = Nothing
@@ -34,7 +34,7 @@ Public Class Pupil_FindSiblingsAcrossGroupsAndTuitionViewModelCollection
     End Sub
 
 
-    Sub New(ParentUpdateableViewModel As Core.ViewModels.IUpdateableViewModel, ParentContainerViewModel As Core.ViewModels.IContainerViewModel, Optional ParentViewModel As Core.ViewModels.IUpdateableViewModel = Nothing)
+    Sub New(ParentUpdateableViewModel As IUpdateableViewModel, ParentContainerViewModel As IContainerViewModel, Optional ParentViewModel As IUpdateableViewModel = Nothing)
 
         Me.ParentUpdateableViewModel = ParentUpdateableViewModel
         ' When ParentViewModel is omitted, it falls back to the updateable parent, so both

@@ -13,7 +13,7 @@ Public Class ReportPupilLevelViewModelCollection
   ''' IsDependancyViewModel defaults to True, so lookups come from the parent unless False is
   ''' passed. Root, parent and flag are set before InitialiseViewModel runs.
   ''' </summary>
-  Public Sub New(RootViewModel As Core.IUpdateableViewModel, ParentViewModel As Core.IUpdateableViewModel, Optional IsDependancyViewModel As Boolean = True)
+  Public Sub New(RootViewModel As IUpdateableViewModel, ParentViewModel As IUpdateableViewModel, Optional IsDependancyViewModel As Boolean = True)
     MyBase.New()
     Me.SetRootViewModel(RootViewModel)
     Me.ParentViewModel = ParentViewModel

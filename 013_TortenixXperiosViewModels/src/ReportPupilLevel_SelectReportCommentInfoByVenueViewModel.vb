@@ -7,7 +7,7 @@ Imports Tortenix.Core
 ''' _Formatted text. Per-user overrides are always consulted before the built-in defaults.
 ''' </summary>
 Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
-    Inherits Core.ViewModels.ListItemBaseViewModel
+    Inherits ListItemBaseViewModel
 
     ''' <summary>
     ''' This is a typed view of the base ParentListCollection. It returns Nothing when the row
@@ -37,7 +37,7 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
     '------------------------------------------------------------------------------------------------------
     ' PASS THROUGH OF SOME COMMONLY-USED PARENT PROPERTIES OTHERWISE PARENTING GETS PAINFUL
     '------------------------------------------------------------------------------------------------------
-    Public ReadOnly Property ParentUpdateableViewModel As Core.ViewModels.IUpdateableViewModel
+    Public ReadOnly Property ParentUpdateableViewModel As IUpdateableViewModel
         Get
             ' Rows without a collection give callers Nothing instead of throwing, so callers
             ' must check the result.
@@ -46,7 +46,7 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
         End Get
     End Property
 
-    Public ReadOnly Property ParentContainerViewModel As Core.ViewModels.IContainerViewModel
+    Public ReadOnly Property ParentContainerViewModel As IContainerViewModel
         Get
             ' The same null guard as ParentUpdateableViewModel.
             If ParentCollection Is Nothing Then Return Nothing
@@ -139,7 +139,7 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
             ' A user-defined label takes precedence. Otherwise the language table is searched
             ' by the property name, falling back to the English text given here.
             If UserGetLabelDsc(NameOf(ActivityPlanDsc), sAns) = False Then
-                sAns = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString(NameOf(ActivityPlanDsc), "Activity Plan")
+                sAns = Xperios.ViewModels.XperiosLanguage.GetLanguageString(NameOf(ActivityPlanDsc), "Activity Plan")
             End If
             ActivityPlanDsc_Label = sAns
         End Get
@@ -149,14 +149,14 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
             ' A per-user visibility setting overrides the view-mode rules. Down always hides,
             ' Up always shows, and any other result falls through to the ViewMode check.
             Select Case UserCodeCheckVisibility(NameOf(ActivityPlanDsc))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Down : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Up : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Down : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Up : Return True
             End Select
             Select Case ViewMode
-                Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Edit : Return True
+                Case TortenixCoreEnums.ViewModeEnum.Edit : Return True
                 ' In read-only mode empty values are hidden. VB's = treats Nothing as equal to
                 ' "", so a Nothing value is hidden too.
-                Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.ReadOnly_ : If ActivityPlanDsc = "" Then Return False Else Return True
+                Case TortenixCoreEnums.ViewModeEnum.ReadOnly_ : If ActivityPlanDsc = "" Then Return False Else Return True
                 ' Any view mode other than Edit and read-only shows the field.
                 Case Else : Return True
             End Select
@@ -198,7 +198,7 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
         Get
             Dim sAns As String = ""
             If UserGetLabelDsc(NameOf(AttendedSessionsCount), sAns) = False Then
-                sAns = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString(NameOf(AttendedSessionsCount), "Attended Sessions Count")
+                sAns = Xperios.ViewModels.XperiosLanguage.GetLanguageString(NameOf(AttendedSessionsCount), "Attended Sessions Count")
             End If
             AttendedSessionsCount_Label = sAns
         End Get
@@ -224,16 +224,16 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
     Public ReadOnly Property AttendedSessionsCount_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility(NameOf(AttendedSessionsCount))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Down : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Up : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Down : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Up : Return True
             End Select
             Select Case ViewMode
-                Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Edit : Return True
+                Case TortenixCoreEnums.ViewModeEnum.Edit : Return True
                 ' Only a stored 0 hides this field in read-only mode. When the count is
                 ' Nothing, the comparison yields Nothing, which If treats as False. A missing
                 ' count therefore stays visible. For example, 0 hides the field, while Nothing
                 ' and 3 both show it.
-                Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.ReadOnly_ : If AttendedSessionsCount = 0 Then Return False Else Return True
+                Case TortenixCoreEnums.ViewModeEnum.ReadOnly_ : If AttendedSessionsCount = 0 Then Return False Else Return True
                 Case Else : Return True
             End Select
         End Get
@@ -269,7 +269,7 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
         Get
             Dim sAns As String = ""
             If UserGetLabelDsc(NameOf(EndAssessmentCode), sAns) = False Then
-                sAns = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString(NameOf(EndAssessmentCode), "End Assessment Code")
+                sAns = Xperios.ViewModels.XperiosLanguage.GetLanguageString(NameOf(EndAssessmentCode), "End Assessment Code")
             End If
             EndAssessmentCode_Label = sAns
         End Get
@@ -277,13 +277,13 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
     Public ReadOnly Property EndAssessmentCode_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility(NameOf(EndAssessmentCode))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Down : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Up : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Down : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Up : Return True
             End Select
             Select Case ViewMode
-                Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Edit : Return True
+                Case TortenixCoreEnums.ViewModeEnum.Edit : Return True
                 ' An empty or Nothing code is hidden in read-only mode.
-                Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.ReadOnly_ : If EndAssessmentCode = "" Then Return False Else Return True
+                Case TortenixCoreEnums.ViewModeEnum.ReadOnly_ : If EndAssessmentCode = "" Then Return False Else Return True
                 Case Else : Return True
             End Select
         End Get
@@ -332,7 +332,7 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
         Get
             Dim sAns As String = ""
             If UserGetLabelDsc(NameOf(EndAssessmentCodeDate), sAns) = False Then
-                sAns = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString(NameOf(EndAssessmentCodeDate), "End Assessment Code Date")
+                sAns = Xperios.ViewModels.XperiosLanguage.GetLanguageString(NameOf(EndAssessmentCodeDate), "End Assessment Code Date")
             End If
             EndAssessmentCodeDate_Label = sAns
         End Get
@@ -355,13 +355,13 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
     Public ReadOnly Property EndAssessmentCodeDate_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility(NameOf(EndAssessmentCodeDate))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Down : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Up : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Down : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Up : Return True
             End Select
             Select Case ViewMode
-                Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Edit : Return True
+                Case TortenixCoreEnums.ViewModeEnum.Edit : Return True
                 ' In read-only mode the date is shown only when it has a value.
-                Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.ReadOnly_ : If EndAssessmentCodeDate.HasValue = False Then Return False Else Return True
+                Case TortenixCoreEnums.ViewModeEnum.ReadOnly_ : If EndAssessmentCodeDate.HasValue = False Then Return False Else Return True
                 Case Else : Return True
             End Select
         End Get
@@ -396,7 +396,7 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
         Get
             Dim sAns As String = ""
             If UserGetLabelDsc(NameOf(FirstName), sAns) = False Then
-                sAns = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString(NameOf(FirstName), "First Name")
+                sAns = Xperios.ViewModels.XperiosLanguage.GetLanguageString(NameOf(FirstName), "First Name")
             End If
             FirstName_Label = sAns
         End Get
@@ -404,12 +404,12 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
     Public ReadOnly Property FirstName_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility(NameOf(FirstName))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Down : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Up : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Down : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Up : Return True
             End Select
             Select Case ViewMode
-                Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Edit : Return True
-                Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.ReadOnly_ : If FirstName = "" Then Return False Else Return True
+                Case TortenixCoreEnums.ViewModeEnum.Edit : Return True
+                Case TortenixCoreEnums.ViewModeEnum.ReadOnly_ : If FirstName = "" Then Return False Else Return True
                 Case Else : Return True
             End Select
         End Get
@@ -442,7 +442,7 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
         Get
             Dim sAns As String = ""
             If UserGetLabelDsc(NameOf(LastName), sAns) = False Then
-                sAns = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString(NameOf(LastName), "Last Name")
+                sAns = Xperios.ViewModels.XperiosLanguage.GetLanguageString(NameOf(LastName), "Last Name")
             End If
             LastName_Label = sAns
         End Get
@@ -450,12 +450,12 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
     Public ReadOnly Property LastName_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility(NameOf(LastName))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Down : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Up : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Down : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Up : Return True
             End Select
             Select Case ViewMode
-                Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Edit : Return True
-                Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.ReadOnly_ : If LastName = "" Then Return False Else Return True
+                Case TortenixCoreEnums.ViewModeEnum.Edit : Return True
+                Case TortenixCoreEnums.ViewModeEnum.ReadOnly_ : If LastName = "" Then Return False Else Return True
                 Case Else : Return True
             End Select
         End Get
@@ -491,7 +491,7 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
         Get
             Dim sAns As String = ""
             If UserGetLabelDsc(NameOf(ReportAuthorisedBy), sAns) = False Then
-                sAns = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString(NameOf(ReportAuthorisedBy), "Report Authorised By")
+                sAns = Xperios.ViewModels.XperiosLanguage.GetLanguageString(NameOf(ReportAuthorisedBy), "Report Authorised By")
             End If
             ReportAuthorisedBy_Label = sAns
         End Get
@@ -511,13 +511,13 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
     Public ReadOnly Property ReportAuthorisedBy_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility(NameOf(ReportAuthorisedBy))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Down : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Up : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Down : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Up : Return True
             End Select
             Select Case ViewMode
-                Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Edit : Return True
+                Case TortenixCoreEnums.ViewModeEnum.Edit : Return True
                 ' In read-only mode the field is shown only when a value is present.
-                Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.ReadOnly_ : If ReportAuthorisedBy.HasValue = False Then Return False Else Return True
+                Case TortenixCoreEnums.ViewModeEnum.ReadOnly_ : If ReportAuthorisedBy.HasValue = False Then Return False Else Return True
                 Case Else : Return True
             End Select
         End Get
@@ -551,7 +551,7 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
         Get
             Dim sAns As String = ""
             If UserGetLabelDsc(NameOf(ReportManagerComment), sAns) = False Then
-                sAns = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString(NameOf(ReportManagerComment), "Report Manager Comment")
+                sAns = Xperios.ViewModels.XperiosLanguage.GetLanguageString(NameOf(ReportManagerComment), "Report Manager Comment")
             End If
             ReportManagerComment_Label = sAns
         End Get
@@ -560,12 +560,12 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
     Public ReadOnly Property ReportManagerComment_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility(NameOf(ReportManagerComment))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Down : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Up : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Down : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Up : Return True
             End Select
             Select Case ViewMode
-                Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Edit : Return True
-                Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.ReadOnly_ : If ReportManagerComment = "" Then Return False Else Return True
+                Case TortenixCoreEnums.ViewModeEnum.Edit : Return True
+                Case TortenixCoreEnums.ViewModeEnum.ReadOnly_ : If ReportManagerComment = "" Then Return False Else Return True
                 Case Else : Return True
             End Select
         End Get
@@ -598,7 +598,7 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
         Get
             Dim sAns As String = ""
             If UserGetLabelDsc(NameOf(ReportPupil), sAns) = False Then
-                sAns = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString(NameOf(ReportPupil), "Report Pupil")
+                sAns = Xperios.ViewModels.XperiosLanguage.GetLanguageString(NameOf(ReportPupil), "Report Pupil")
             End If
             ReportPupil_Label = sAns
         End Get
@@ -606,14 +606,14 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
     Public ReadOnly Property ReportPupil_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility(NameOf(ReportPupil))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Down : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Up : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Down : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Up : Return True
             End Select
             Select Case ViewMode
-                Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Edit : Return True
+                Case TortenixCoreEnums.ViewModeEnum.Edit : Return True
                 ' Read-only mode always shows this field unless a per-user setting hides it,
                 ' because no empty check is made for it.
-                Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.ReadOnly_ : Return True
+                Case TortenixCoreEnums.ViewModeEnum.ReadOnly_ : Return True
                 Case Else : Return True
             End Select
         End Get
@@ -647,7 +647,7 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
         Get
             Dim sAns As String = ""
             If UserGetLabelDsc(NameOf(ReportStatus), sAns) = False Then
-                sAns = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString(NameOf(ReportStatus), "Report Status")
+                sAns = Xperios.ViewModels.XperiosLanguage.GetLanguageString(NameOf(ReportStatus), "Report Status")
             End If
             ReportStatus_Label = sAns
         End Get
@@ -655,13 +655,13 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
     Public ReadOnly Property ReportStatus_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility(NameOf(ReportStatus))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Down : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Up : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Down : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Up : Return True
             End Select
             Select Case ViewMode
-                Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Edit : Return True
+                Case TortenixCoreEnums.ViewModeEnum.Edit : Return True
                 ' An empty or Nothing status is hidden in read-only mode.
-                Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.ReadOnly_ : If ReportStatus = "" Then Return False Else Return True
+                Case TortenixCoreEnums.ViewModeEnum.ReadOnly_ : If ReportStatus = "" Then Return False Else Return True
                 Case Else : Return True
             End Select
         End Get
@@ -694,7 +694,7 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
         Get
             Dim sAns As String = ""
             If UserGetLabelDsc(NameOf(ReportTeacherComment), sAns) = False Then
-                sAns = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString(NameOf(ReportTeacherComment), "Report Teacher Comment")
+                sAns = Xperios.ViewModels.XperiosLanguage.GetLanguageString(NameOf(ReportTeacherComment), "Report Teacher Comment")
             End If
             ReportTeacherComment_Label = sAns
         End Get
@@ -703,12 +703,12 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
     Public ReadOnly Property ReportTeacherComment_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility(NameOf(ReportTeacherComment))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Down : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Up : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Down : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Up : Return True
             End Select
             Select Case ViewMode
-                Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Edit : Return True
-                Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.ReadOnly_ : If ReportTeacherComment = "" Then Return False Else Return True
+                Case TortenixCoreEnums.ViewModeEnum.Edit : Return True
+                Case TortenixCoreEnums.ViewModeEnum.ReadOnly_ : If ReportTeacherComment = "" Then Return False Else Return True
                 Case Else : Return True
             End Select
         End Get
@@ -745,7 +745,7 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
         Get
             Dim sAns As String = ""
             If UserGetLabelDsc(NameOf(SourceType), sAns) = False Then
-                sAns = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString(NameOf(SourceType), "Source Type")
+                sAns = Xperios.ViewModels.XperiosLanguage.GetLanguageString(NameOf(SourceType), "Source Type")
             End If
             SourceType_Label = sAns
         End Get
@@ -753,14 +753,14 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
     Public ReadOnly Property SourceType_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility(NameOf(SourceType))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Down : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Up : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Down : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Up : Return True
             End Select
             Select Case ViewMode
-                Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Edit : Return True
+                Case TortenixCoreEnums.ViewModeEnum.Edit : Return True
                 ' Zero counts as unset and is hidden in read-only mode. Any other number,
                 ' including a negative one, is shown.
-                Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.ReadOnly_ : If SourceType = 0 Then Return False Else Return True
+                Case TortenixCoreEnums.ViewModeEnum.ReadOnly_ : If SourceType = 0 Then Return False Else Return True
                 Case Else : Return True
             End Select
         End Get
@@ -795,7 +795,7 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
         Get
             Dim sAns As String = ""
             If UserGetLabelDsc(NameOf(StartAssessmentCode), sAns) = False Then
-                sAns = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString(NameOf(StartAssessmentCode), "Start Assessment Code")
+                sAns = Xperios.ViewModels.XperiosLanguage.GetLanguageString(NameOf(StartAssessmentCode), "Start Assessment Code")
             End If
             StartAssessmentCode_Label = sAns
         End Get
@@ -803,12 +803,12 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
     Public ReadOnly Property StartAssessmentCode_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility(NameOf(StartAssessmentCode))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Down : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Up : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Down : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Up : Return True
             End Select
             Select Case ViewMode
-                Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Edit : Return True
-                Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.ReadOnly_ : If StartAssessmentCode = "" Then Return False Else Return True
+                Case TortenixCoreEnums.ViewModeEnum.Edit : Return True
+                Case TortenixCoreEnums.ViewModeEnum.ReadOnly_ : If StartAssessmentCode = "" Then Return False Else Return True
                 Case Else : Return True
             End Select
         End Get
@@ -853,7 +853,7 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
         Get
             Dim sAns As String = ""
             If UserGetLabelDsc(NameOf(StartAssessmentCodeDate), sAns) = False Then
-                sAns = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString(NameOf(StartAssessmentCodeDate), "Start Assessment Code Date")
+                sAns = Xperios.ViewModels.XperiosLanguage.GetLanguageString(NameOf(StartAssessmentCodeDate), "Start Assessment Code Date")
             End If
             StartAssessmentCodeDate_Label = sAns
         End Get
@@ -875,13 +875,13 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
     Public ReadOnly Property StartAssessmentCodeDate_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility(NameOf(StartAssessmentCodeDate))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Down : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Up : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Down : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Up : Return True
             End Select
             Select Case ViewMode
-                Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Edit : Return True
+                Case TortenixCoreEnums.ViewModeEnum.Edit : Return True
                 ' In read-only mode the date is shown only when it has a value.
-                Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.ReadOnly_ : If StartAssessmentCodeDate.HasValue = False Then Return False Else Return True
+                Case TortenixCoreEnums.ViewModeEnum.ReadOnly_ : If StartAssessmentCodeDate.HasValue = False Then Return False Else Return True
                 Case Else : Return True
             End Select
         End Get
@@ -914,7 +914,7 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
         Get
             Dim sAns As String = ""
             If UserGetLabelDsc(NameOf(TeacherFirstName), sAns) = False Then
-                sAns = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString(NameOf(TeacherFirstName), "Teacher First Name")
+                sAns = Xperios.ViewModels.XperiosLanguage.GetLanguageString(NameOf(TeacherFirstName), "Teacher First Name")
             End If
             TeacherFirstName_Label = sAns
         End Get
@@ -922,12 +922,12 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
     Public ReadOnly Property TeacherFirstName_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility(NameOf(TeacherFirstName))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Down : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Up : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Down : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Up : Return True
             End Select
             Select Case ViewMode
-                Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Edit : Return True
-                Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.ReadOnly_ : If TeacherFirstName = "" Then Return False Else Return True
+                Case TortenixCoreEnums.ViewModeEnum.Edit : Return True
+                Case TortenixCoreEnums.ViewModeEnum.ReadOnly_ : If TeacherFirstName = "" Then Return False Else Return True
                 Case Else : Return True
             End Select
         End Get
@@ -960,7 +960,7 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
         Get
             Dim sAns As String = ""
             If UserGetLabelDsc(NameOf(TeacherLastName), sAns) = False Then
-                sAns = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString(NameOf(TeacherLastName), "Teacher Last Name")
+                sAns = Xperios.ViewModels.XperiosLanguage.GetLanguageString(NameOf(TeacherLastName), "Teacher Last Name")
             End If
             TeacherLastName_Label = sAns
         End Get
@@ -968,12 +968,12 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
     Public ReadOnly Property TeacherLastName_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility(NameOf(TeacherLastName))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Down : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Up : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Down : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Up : Return True
             End Select
             Select Case ViewMode
-                Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Edit : Return True
-                Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.ReadOnly_ : If TeacherLastName = "" Then Return False Else Return True
+                Case TortenixCoreEnums.ViewModeEnum.Edit : Return True
+                Case TortenixCoreEnums.ViewModeEnum.ReadOnly_ : If TeacherLastName = "" Then Return False Else Return True
                 Case Else : Return True
             End Select
         End Get
@@ -1008,7 +1008,7 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
         Get
             Dim sAns As String = ""
             If UserGetLabelDsc(NameOf(TotalSessionsCount), sAns) = False Then
-                sAns = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString(NameOf(TotalSessionsCount), "Total Sessions Count")
+                sAns = Xperios.ViewModels.XperiosLanguage.GetLanguageString(NameOf(TotalSessionsCount), "Total Sessions Count")
             End If
             TotalSessionsCount_Label = sAns
         End Get
@@ -1030,14 +1030,14 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
     Public ReadOnly Property TotalSessionsCount_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility(NameOf(TotalSessionsCount))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Down : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Up : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Down : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Up : Return True
             End Select
             Select Case ViewMode
-                Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Edit : Return True
+                Case TortenixCoreEnums.ViewModeEnum.Edit : Return True
                 ' Only a stored 0 hides the field. A Nothing count makes the comparison
                 ' Nothing, which If treats as False, so the field stays visible.
-                Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.ReadOnly_ : If TotalSessionsCount = 0 Then Return False Else Return True
+                Case TortenixCoreEnums.ViewModeEnum.ReadOnly_ : If TotalSessionsCount = 0 Then Return False Else Return True
                 Case Else : Return True
             End Select
         End Get
@@ -1071,7 +1071,7 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
         Get
             Dim sAns As String = ""
             If UserGetLabelDsc(NameOf(VenueName), sAns) = False Then
-                sAns = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString(NameOf(VenueName), "Venue Name")
+                sAns = Xperios.ViewModels.XperiosLanguage.GetLanguageString(NameOf(VenueName), "Venue Name")
             End If
             VenueName_Label = sAns
         End Get
@@ -1079,13 +1079,13 @@ Public Class ReportPupilLevel_SelectReportCommentInfoByVenueViewModel
     Public ReadOnly Property VenueName_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility(NameOf(VenueName))
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Down : Return False
-                Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Up : Return True
+                Case TortenixCoreEnums.CheckVisibilityEnum.Down : Return False
+                Case TortenixCoreEnums.CheckVisibilityEnum.Up : Return True
             End Select
             Select Case ViewMode
-                Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Edit : Return True
+                Case TortenixCoreEnums.ViewModeEnum.Edit : Return True
                 ' An empty or Nothing venue is hidden in read-only mode.
-                Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.ReadOnly_ : If VenueName = "" Then Return False Else Return True
+                Case TortenixCoreEnums.ViewModeEnum.ReadOnly_ : If VenueName = "" Then Return False Else Return True
                 Case Else : Return True
             End Select
         End Get

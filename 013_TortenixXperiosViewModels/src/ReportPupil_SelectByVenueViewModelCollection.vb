@@ -14,7 +14,7 @@ Public Class ReportPupil_SelectByVenueViewModelCollection
 		Call MyBase.New()
 	End Sub
 
-	Public Sub New(ByVal ParentContainerViewModel As Core.ViewModels.IContainerViewModel)
+	Public Sub New(ByVal ParentContainerViewModel As IContainerViewModel)
 		ParentUpdateableViewModel = Nothing
 		ParentViewModel = Nothing
 		IsDependancyViewModel = False
@@ -23,7 +23,7 @@ Public Class ReportPupil_SelectByVenueViewModelCollection
 		Call DefineMenuToolBar()
 	End Sub
 
-	Public Sub New(ByVal ParentUpdateableViewModel As Core.ViewModels.IUpdateableViewModel, ByVal ParentContainerViewModel As Core.ViewModels.IContainerViewModel, Optional ParentViewModel As Core.ViewModels.IUpdateableViewModel = Nothing)
+	Public Sub New(ByVal ParentUpdateableViewModel As IUpdateableViewModel, ByVal ParentContainerViewModel As IContainerViewModel, Optional ParentViewModel As IUpdateableViewModel = Nothing)
 		Me.ParentUpdateableViewModel = ParentUpdateableViewModel
 		' When no separate parent is given, the updateable parent also serves as
 		' ParentViewModel.

@@ -34,7 +34,7 @@ Partial Public Class ResourceGroupViewModel
 
 #Region "Public Methods"
 
-	Public Overrides Function FilterLookup(Of T)(LKName As String, LKList As List(Of T)) As List(Of T)
+	Public Overrides Function FilterLookup(Of T As ILKBaseViewModel)(LKName As String, LKList As List(Of T)) As List(Of T)
 		Select Case LKName
 			Case "ActivityRate"
 				' The lambda parameter type assumes this list holds activity rate lookups; only

@@ -1,7 +1,7 @@
 Imports Tortenix.Core
 Imports Tortenix.Xperios.Models
 Public Class Resource_SelectByResourceGroupAndTeacherIDViewModelCollection
-    Inherits Core.ViewModels.ListBaseViewModelCollection(Of Tortenix.Xperios.ViewModels.Resource_SelectByResourceGroupAndTeacherIDViewModel)
+    Inherits ListBaseViewModelCollection(Of Tortenix.Xperios.ViewModels.Resource_SelectByResourceGroupAndTeacherIDViewModel)
 
     ''' <summary>
     ''' This constructor skips InitialiseViewModel and DefineMenuToolBar, unlike the other two.

@@ -10,7 +10,7 @@ Public Class SLARequestChangeEvent_SelectByRequestChangeViewModelCollection
     Public Sub New()
         MyBase.New()
     End Sub
-    Public Sub New(ParentContainerViewModel As Core.ViewModels.IContainerViewModel)
+    Public Sub New(ParentContainerViewModel As IContainerViewModel)
         Me.ParentUpdateableViewModel = Nothing
         Me.ParentViewModel = Nothing
         MyBase.IsDependancyViewModel = False
@@ -19,9 +19,9 @@ Public Class SLARequestChangeEvent_SelectByRequestChangeViewModelCollection
         DefineMenuToolBar()
     End Sub
 
-    Public Sub New(ParentUpdateableViewModel As Core.ViewModels.IUpdateableViewModel,
-                   ParentContainerViewModel As Core.ViewModels.IContainerViewModel,
-                   Optional ParentViewModel As Core.ViewModels.IUpdateableViewModel = Nothing)
+    Public Sub New(ParentUpdateableViewModel As IUpdateableViewModel,
+                   ParentContainerViewModel As IContainerViewModel,
+                   Optional ParentViewModel As IUpdateableViewModel = Nothing)
 
         Me.ParentUpdateableViewModel = ParentUpdateableViewModel
         If ParentViewModel Is Nothing Then

@@ -113,7 +113,7 @@ Partial Public Class SLAViewModel
 
     End Sub
 
-    Public Overrides Function FilterLookup(Of T)(LKName As String, LKList As List(Of T)) As List(Of T)
+    Public Overrides Function FilterLookup(Of T As ILKBaseViewModel)(LKName As String, LKList As List(Of T)) As List(Of T)
 
         Select Case LKName
 

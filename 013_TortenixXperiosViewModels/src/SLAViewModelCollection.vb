@@ -136,7 +136,7 @@ Public Class SLAViewModelCollection
 #End Region
 
 #Region "Client Framework methods and Properties for Activities and Schedule/Diary views"
-    Public ReadOnly Property ContactLedgerViewModelCollection() As ContactLedgerViewModelCollection Implements IActivityClientViewModel.ContactLedgerViewModelCollection
+    Public ReadOnly Property ContactLedgerViewModelCollection() As ContactLedgerViewModelCollection
         Get
             ' When RootViewModel is Nothing, GetType yields Nothing and IsAssignableFrom returns
             ' False, so the error branch is taken rather than a null reference.
@@ -168,7 +168,7 @@ Public Class SLAViewModelCollection
             End If
         End Get
     End Property
-    Public ReadOnly Property ActivityPlanViewModelCollection As ActivityPlanViewModelCollection Implements IActivityClientViewModel.ActivityPlanViewModelCollection
+    Public ReadOnly Property ActivityPlanViewModelCollection As ActivityPlanViewModelCollection
         Get
             If GetType(IActivityServiceViewModel).IsAssignableFrom(RootViewModel?.GetType) Then
                 Return CType(RootViewModel, IActivityServiceViewModel).ActivityPlanViewModelCollection
@@ -178,7 +178,7 @@ Public Class SLAViewModelCollection
             End If
         End Get
     End Property
-    Public ReadOnly Property PupilActivityViewModelCollection As PupilActivityViewModelCollection Implements IActivityClientViewModel.PupilActivityViewModelCollection
+    Public ReadOnly Property PupilActivityViewModelCollection As PupilActivityViewModelCollection
         Get
             If GetType(IActivityServiceViewModel).IsAssignableFrom(RootViewModel?.GetType) Then
                 Return CType(RootViewModel, IActivityServiceViewModel).PupilActivityViewModelCollection
@@ -188,7 +188,7 @@ Public Class SLAViewModelCollection
             End If
         End Get
     End Property
-    Public ReadOnly Property ResourceAssignmentViewModelCollection As ResourceAssignmentViewModelCollection Implements IActivityClientViewModel.ResourceAssignmentViewModelCollection
+    Public ReadOnly Property ResourceAssignmentViewModelCollection As ResourceAssignmentViewModelCollection
         Get
             If GetType(IActivityServiceViewModel).IsAssignableFrom(RootViewModel?.GetType) Then
                 Return CType(RootViewModel, IActivityServiceViewModel).ResourceAssignmentViewModelCollection

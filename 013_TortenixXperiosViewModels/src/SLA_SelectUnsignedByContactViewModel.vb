@@ -693,7 +693,7 @@ Public Class SLA_SelectUnsignedByContactViewModel
 
 #Region "Standard Admin Properties"
 
-    Public ReadOnly Property ParentUpdateableViewModel As Core.ViewModels.IUpdateableViewModel
+    Public ReadOnly Property ParentUpdateableViewModel As IUpdateableViewModel
         Get
             ' A row built in design mode has no parent collection, so this yields Nothing
             ' rather than failing.
@@ -705,7 +705,7 @@ Public Class SLA_SelectUnsignedByContactViewModel
         End Get
     End Property
 
-    Public ReadOnly Property ParentContainerViewModel As Core.ViewModels.IContainerViewModel
+    Public ReadOnly Property ParentContainerViewModel As IContainerViewModel
         Get
             ' Yields Nothing when the row has no parent collection.
             If ParentCollection Is Nothing Then

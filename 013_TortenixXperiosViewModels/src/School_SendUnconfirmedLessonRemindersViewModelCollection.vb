@@ -13,7 +13,7 @@ Public Class School_SendUnconfirmedLessonRemindersViewModelCollection
     ' Do Nothing
   End Sub
 
-  Public Sub New(ParentContainerViewModel As Core.ViewModels.IContainerViewModel)
+  Public Sub New(ParentContainerViewModel As IContainerViewModel)
     ' A container-only instance has no parent view models and is not a dependency view model.
     Me.ParentUpdateableViewModel = Nothing
     Me.ParentViewModel = Nothing
@@ -24,9 +24,9 @@ Public Class School_SendUnconfirmedLessonRemindersViewModelCollection
     DefineMenuToolBar()
   End Sub
 
-  Sub New(ParentUpdateableViewModel As Core.ViewModels.IUpdateableViewModel,
-          ParentContainerViewModel As Core.ViewModels.IContainerViewModel,
-          Optional ParentViewModel As Core.ViewModels.IUpdateableViewModel = Nothing)
+  Sub New(ParentUpdateableViewModel As IUpdateableViewModel,
+          ParentContainerViewModel As IContainerViewModel,
+          Optional ParentViewModel As IUpdateableViewModel = Nothing)
 
     Me.ParentUpdateableViewModel = ParentUpdateableViewModel
     ' When no separate parent is given, the updateable parent also serves as the parent view

@@ -85,7 +85,7 @@ Public Class ServiceRequest_SelectBySchoolProspectusAcademicYearViewModel
             ' the label comes from XperiosLanguage, keyed by the property name and given the
             ' English text shown.
             If UserGetLabelDsc("AcademicYear", LabelDsc) = False Then
-                LabelDsc = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("AcademicYear", "Academic Year")
+                LabelDsc = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("AcademicYear", "Academic Year")
             End If
             Return LabelDsc
         End Get
@@ -156,7 +156,7 @@ Public Class ServiceRequest_SelectBySchoolProspectusAcademicYearViewModel
             ' The label lookup key is the property name; the user label takes precedence over the
             ' XperiosLanguage text.
             If UserGetLabelDsc("ActivityRate", LabelDsc) = False Then
-                LabelDsc = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ActivityRate", "Activity Rate")
+                LabelDsc = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("ActivityRate", "Activity Rate")
             End If
             Return LabelDsc
         End Get
@@ -245,7 +245,7 @@ Public Class ServiceRequest_SelectBySchoolProspectusAcademicYearViewModel
         Get
             Dim LabelDsc As String = ""
             If UserGetLabelDsc("DateApprovedByTeacher", LabelDsc) = False Then
-                LabelDsc = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("DateApprovedByTeacher", "Date Approved By Teacher")
+                LabelDsc = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("DateApprovedByTeacher", "Date Approved By Teacher")
             End If
             Return LabelDsc
         End Get
@@ -345,7 +345,7 @@ Public Class ServiceRequest_SelectBySchoolProspectusAcademicYearViewModel
         Get
             Dim LabelDsc As String = ""
             If UserGetLabelDsc("Duration", LabelDsc) = False Then
-                LabelDsc = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("Duration", "Duration")
+                LabelDsc = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("Duration", "Duration")
             End If
             Return LabelDsc
         End Get
@@ -435,7 +435,7 @@ Public Class ServiceRequest_SelectBySchoolProspectusAcademicYearViewModel
         Get
             Dim LabelDsc As String = ""
             If UserGetLabelDsc("FromDate", LabelDsc) = False Then
-                LabelDsc = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("FromDate", "From Date")
+                LabelDsc = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("FromDate", "From Date")
             End If
             Return LabelDsc
         End Get
@@ -533,7 +533,7 @@ Public Class ServiceRequest_SelectBySchoolProspectusAcademicYearViewModel
         Get
             Dim LabelDsc As String = ""
             If UserGetLabelDsc("ProspectusItem", LabelDsc) = False Then
-                LabelDsc = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ProspectusItem", "Prospectus Item")
+                LabelDsc = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("ProspectusItem", "Prospectus Item")
             End If
             Return LabelDsc
         End Get
@@ -625,7 +625,7 @@ Public Class ServiceRequest_SelectBySchoolProspectusAcademicYearViewModel
         Get
             Dim LabelDsc As String = ""
             If UserGetLabelDsc("Quantity", LabelDsc) = False Then
-                LabelDsc = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("Quantity", "Quantity")
+                LabelDsc = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("Quantity", "Quantity")
             End If
             Return LabelDsc
         End Get
@@ -694,7 +694,7 @@ Public Class ServiceRequest_SelectBySchoolProspectusAcademicYearViewModel
         Get
             Dim LabelDsc As String = ""
             If UserGetLabelDsc("ServiceRequest", LabelDsc) = False Then
-                LabelDsc = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ServiceRequest", "Service Request")
+                LabelDsc = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("ServiceRequest", "Service Request")
             End If
             Return LabelDsc
         End Get
@@ -761,7 +761,7 @@ Public Class ServiceRequest_SelectBySchoolProspectusAcademicYearViewModel
         Get
             Dim LabelDsc As String = ""
             If UserGetLabelDsc("TermRequired1", LabelDsc) = False Then
-                LabelDsc = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("TermRequired1", "Term Required 1")
+                LabelDsc = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("TermRequired1", "Term Required 1")
             End If
             Return LabelDsc
         End Get
@@ -825,7 +825,7 @@ Public Class ServiceRequest_SelectBySchoolProspectusAcademicYearViewModel
         Get
             Dim LabelDsc As String = ""
             If UserGetLabelDsc("TermRequired2", LabelDsc) = False Then
-                LabelDsc = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("TermRequired2", "Term Required 2")
+                LabelDsc = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("TermRequired2", "Term Required 2")
             End If
             Return LabelDsc
         End Get
@@ -887,7 +887,7 @@ Public Class ServiceRequest_SelectBySchoolProspectusAcademicYearViewModel
         Get
             Dim LabelDsc As String = ""
             If UserGetLabelDsc("TermRequired3", LabelDsc) = False Then
-                LabelDsc = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("TermRequired3", "Term Required 3")
+                LabelDsc = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("TermRequired3", "Term Required 3")
             End If
             Return LabelDsc
         End Get
@@ -949,7 +949,7 @@ Public Class ServiceRequest_SelectBySchoolProspectusAcademicYearViewModel
         Get
             Dim LabelDsc As String = ""
             If UserGetLabelDsc("TermRequired4", LabelDsc) = False Then
-                LabelDsc = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("TermRequired4", "Term Required 4")
+                LabelDsc = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("TermRequired4", "Term Required 4")
             End If
             Return LabelDsc
         End Get
@@ -1011,7 +1011,7 @@ Public Class ServiceRequest_SelectBySchoolProspectusAcademicYearViewModel
         Get
             Dim LabelDsc As String = ""
             If UserGetLabelDsc("TermRequired5", LabelDsc) = False Then
-                LabelDsc = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("TermRequired5", "Term Required 5")
+                LabelDsc = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("TermRequired5", "Term Required 5")
             End If
             Return LabelDsc
         End Get
@@ -1073,7 +1073,7 @@ Public Class ServiceRequest_SelectBySchoolProspectusAcademicYearViewModel
         Get
             Dim LabelDsc As String = ""
             If UserGetLabelDsc("TermRequired6", LabelDsc) = False Then
-                LabelDsc = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("TermRequired6", "Term Required 6")
+                LabelDsc = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("TermRequired6", "Term Required 6")
             End If
             Return LabelDsc
         End Get

@@ -72,7 +72,7 @@ Partial Public Class ServiceTypeViewModel
         End Select
     End Function
 
-    Public Overrides Function FilterLookup(Of T)(LKName As String, LKList As List(Of T)) As List(Of T)
+    Public Overrides Function FilterLookup(Of T As ILKBaseViewModel)(LKName As String, LKList As List(Of T)) As List(Of T)
         Select Case LKName
             Case "ServiceType"
                 ' The ServiceType lookup offers only unarchived Application Area types.

@@ -3,7 +3,7 @@ Imports Tortenix.Core.DataEnums
 Imports Tortenix.Core.ViewModels.TortenixCoreEnums
 Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
-Imports Tortenix.Xperios.Shared.ViewModels.XperiosLanguage
+Imports Tortenix.Xperios.ViewModels.XperiosLanguage
 
 Imports System.ComponentModel
 Imports Tortenix.Core.ViewModels

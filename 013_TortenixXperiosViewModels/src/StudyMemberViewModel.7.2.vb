@@ -67,7 +67,7 @@ Partial Public Class StudyMemberViewModel
             ' The override hook is tried first. Only when it answers False is the label looked
             ' up by key, with the English text as the fallback.
             If Not UserGetLabelDsc("AuditionApplicant_AuditionTimeSlot", bRet) Then
-                bRet = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("AuditionTimeSlot", "Audition Time Slot")
+                bRet = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("AuditionTimeSlot", "Audition Time Slot")
             End If
             Return bRet
         End Get
@@ -130,7 +130,7 @@ Partial Public Class StudyMemberViewModel
         Get
             Dim bRet = ""
             If Not UserGetLabelDsc("AuditionApplicant_AuditionDsc", bRet) Then
-                bRet = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("AuditionDsc", "Audition")
+                bRet = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("AuditionDsc", "Audition")
             End If
             Return bRet
         End Get
@@ -186,7 +186,7 @@ Partial Public Class StudyMemberViewModel
         Get
             Dim bRet = ""
             If Not UserGetLabelDsc("AuditionApplicant_ServiceType", bRet) Then
-                bRet = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ServiceType", "Service Type")
+                bRet = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("ServiceType", "Service Type")
             End If
             Return bRet
         End Get
@@ -235,7 +235,7 @@ Partial Public Class StudyMemberViewModel
         Get
             Dim bRet = ""
             If Not UserGetLabelDsc("AuditionApplicant_ServiceTypeDsc", bRet) Then
-                bRet = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ServiceTypeDsc", "Service Type")
+                bRet = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("ServiceTypeDsc", "Service Type")
             End If
             Return bRet
         End Get
@@ -290,7 +290,7 @@ Partial Public Class StudyMemberViewModel
         Get
             Dim bRet = ""
             If Not UserGetLabelDsc("AuditionApplicant_ServiceTypeCategory", bRet) Then
-                bRet = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ServiceTypeCategory", "Service Type Category")
+                bRet = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("ServiceTypeCategory", "Service Type Category")
             End If
             Return bRet
         End Get
@@ -341,7 +341,7 @@ Partial Public Class StudyMemberViewModel
         Get
             Dim bRet = ""
             If Not UserGetLabelDsc("AuditionApplicant_AcademicYear", bRet) Then
-                bRet = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("AcademicYear", "Academic Year")
+                bRet = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("AcademicYear", "Academic Year")
             End If
             Return bRet
         End Get
@@ -397,7 +397,7 @@ Partial Public Class StudyMemberViewModel
         Get
             Dim bRet = ""
             If Not UserGetLabelDsc("AuditionApplicant_FirstName", bRet) Then
-                bRet = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("FirstName", "First Name")
+                bRet = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("FirstName", "First Name")
             End If
             Return bRet
         End Get
@@ -451,7 +451,7 @@ Partial Public Class StudyMemberViewModel
         Get
             Dim bRet = ""
             If Not UserGetLabelDsc("AuditionApplicant_LastName", bRet) Then
-                bRet = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("LastName", "Last Name")
+                bRet = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("LastName", "Last Name")
             End If
             Return bRet
         End Get
@@ -507,7 +507,7 @@ Partial Public Class StudyMemberViewModel
         Get
             Dim bRet = ""
             If Not UserGetLabelDsc("AuditionApplicant_BlockAllCommunication", bRet) Then
-                bRet = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("BlockAllCommunication", "Block All Communication")
+                bRet = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("BlockAllCommunication", "Block All Communication")
             End If
             Return bRet
         End Get
@@ -591,7 +591,7 @@ Partial Public Class StudyMemberViewModel
         Get
             Dim bRet = ""
             If Not UserGetLabelDsc("AuditionApplicant_TransValue", bRet) Then
-                bRet = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("TransValue", "Trans Value")
+                bRet = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("TransValue", "Trans Value")
             End If
             Return bRet
         End Get
@@ -669,7 +669,7 @@ Partial Public Class StudyMemberViewModel
         Get
             Dim bRet = ""
             If Not UserGetLabelDsc("AuditionApplicant_PaidValue", bRet) Then
-                bRet = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("PaidValue", "Paid Value")
+                bRet = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("PaidValue", "Paid Value")
             End If
             Return bRet
         End Get
@@ -803,7 +803,7 @@ Partial Public Class StudyMemberViewModel
         Get
             Dim bRet = ""
             If Not UserGetLabelDsc("Debtor_AccountNo", bRet) Then
-                bRet = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("AccountNo", "Account No")
+                bRet = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("AccountNo", "Account No")
             End If
             Return bRet
         End Get
@@ -887,7 +887,7 @@ Partial Public Class StudyMemberViewModel
         Get
             Dim bRet = ""
             If Not UserGetLabelDsc("Debtor_DebtorStatus", bRet) Then
-                bRet = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("DebtorStatus", "Debtor Status")
+                bRet = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("DebtorStatus", "Debtor Status")
             End If
             Return bRet
         End Get
@@ -1020,7 +1020,7 @@ Partial Public Class StudyMemberViewModel
         Get
             Dim bRet = ""
             If Not UserGetLabelDsc("Debtor_DebtAllowanceDate", bRet) Then
-                bRet = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("DebtAllowanceDate", "Debt Allowance Date")
+                bRet = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("DebtAllowanceDate", "Debt Allowance Date")
             End If
             Return bRet
         End Get

@@ -6,7 +6,7 @@ Imports Tortenix.Xperios.Core
 ''' for saving.
 ''' </summary>
 Public Class StudyMemberViewModelCollection
-	Inherits PupilActivityViewModelCollectionBase
+	Inherits PupilActivityViewModelCollection
 
 	''' <summary>
 	''' IsDependancyViewModel defaults to True. Pass False for a top-level collection so that the

@@ -6,7 +6,7 @@ Imports Tortenix.Core.ViewModels
 Imports Tortenix.Xperios.Models
 
 Partial Public Class StudyMember_SelectReInvitesViewModel
-  Inherits Core.ViewModels.ListItemBaseViewModel
+  Inherits ListItemBaseViewModel
 
 
 #Region " 2. New Item Constructors: "

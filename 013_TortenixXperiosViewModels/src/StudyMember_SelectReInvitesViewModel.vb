@@ -7,7 +7,7 @@ Imports Tortenix.Xperios.Shared.ViewModels
 Imports Tortenix.Xperios.Models
 
 Partial Public Class StudyMember_SelectReInvitesViewModel
-  Inherits Core.ViewModels.ListItemBaseViewModel
+  Inherits ListItemBaseViewModel
 
 
 #Region " 4. Display Items: "

@@ -1087,7 +1087,7 @@ Partial Public Class StudyViewModel
         Me.FilterOn = Value
     End Sub
 
-    Public Overrides Function FilterLookup(Of T As {Class, IBaseViewModel})(LKName As String, LKList As List(Of T)) As List(Of T)
+    Public Overrides Function FilterLookup(Of T As ILKBaseViewModel)(LKName As String, LKList As List(Of T)) As List(Of T)
 
         Select Case LKName
             Case "ServiceType"

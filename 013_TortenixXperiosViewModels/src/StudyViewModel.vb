@@ -18,7 +18,7 @@ Partial Public Class StudyViewModel
     Private m_ServiceType_ServiceTypeLK As LKServiceTypeViewModel
     Private m_VATCode_VATCodeLK As LKVATCodeViewModel
     Private m_PupilActivityLoaded As Boolean
-    Private m_StudyMemberViewModelCollection As j
+    Private m_StudyMemberViewModelCollection As StudyMemberViewModelCollection
     Private m_IncomeAnalysisData As ChartDataViewModel
     Private m_MemberAnalysisData As ChartDataViewModel
     Private m_ShowIncomeAnalysisChart As Boolean
@@ -26,8 +26,8 @@ Partial Public Class StudyViewModel
     Private m_ContactLedgerViewModelCollection As ContactLedgerViewModelCollection
     Private m_DiaryViewModelCollection As DiaryViewModelCollection
     Private m_ContactActivityViewModelCollection As ContactActivityViewModelCollection
-    Private m_ActivityPlanViewModelCollection As f
-    Private m_PupilActivityViewModelCollection As j
+    Private m_ActivityPlanViewModelCollection As ActivityPlanViewModelCollection
+    Private m_PupilActivityViewModelCollection As PupilActivityViewModelCollection
     Private m_ResourceAssignmentViewModelCollection As ResourceAssignmentViewModelCollection
 
 #End Region

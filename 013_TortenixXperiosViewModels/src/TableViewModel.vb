@@ -845,8 +845,8 @@ Public Class TableViewModel
                         ' Only a console lookup list that holds tables is kept current. For
                         ' any other list, or none, LookupList stays Nothing and only the sync
                         ' table is written.
-                        If TypeOf Xperios.Shared.ViewModels.XperiosViewModel.ConsoleViewModel.CollectionDisplayContainerViewModel.LKViewModelCollection Is LKTableViewModelCollection Then
-                            LookupList = DirectCast(Xperios.Shared.ViewModels.XperiosViewModel.ConsoleViewModel.CollectionDisplayContainerViewModel.LKViewModelCollection, LKTableViewModelCollection)
+                        If TypeOf Xperios.ViewModels.XperiosViewModel.ConsoleViewModel.DisplayContainerViewModel.LKViewModelCollection Is LKTableViewModelCollection Then
+                            LookupList = DirectCast(Xperios.ViewModels.XperiosViewModel.ConsoleViewModel.DisplayContainerViewModel.LKViewModelCollection, LKTableViewModelCollection)
                         End If
                         ' Kept ahead of AcceptAllChanges below, because UpdateLKDataAsync and
                         ' the per-column updates branch on the model's added, modified and

@@ -4,7 +4,7 @@ Imports Tortenix.Xperios.Core
 ''' Base for one task type's list. It polls the server for items, shows the visible ones sorted by
 ''' label and opens the chosen one.
 ''' </summary>
-Public MustInherit Class TaskViewModelCollection
+Partial Public MustInherit Class TaskViewModelCollection
     Inherits UpdateableViewModel
     Implements ITaskViewModelCollection
 

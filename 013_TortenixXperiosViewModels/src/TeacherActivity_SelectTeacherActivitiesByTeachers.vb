@@ -155,7 +155,7 @@ Public Class TeacherActivity_SelectTeacherActivitiesByTeacherViewModel
             Dim Label As String = ""
             ' A user-defined label takes precedence. Otherwise the language lookup is used, with
             ' the given text as its default.
-            If Not UserGetLabelDsc("Activity",Label) Then Label = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("Activity","Activity")
+            If Not UserGetLabelDsc("Activity",Label) Then Label = Xperios.ViewModels.XperiosLanguage.GetLanguageString("Activity","Activity")
             Return Label
         End Get
     End Property
@@ -236,7 +236,7 @@ Public Class TeacherActivity_SelectTeacherActivitiesByTeacherViewModel
     Public ReadOnly Property ActivityDsc_Label() As String
         Get
             Dim Label As String = ""
-            If Not UserGetLabelDsc("ActivityDsc",Label) Then Label = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ActivityDsc","Activity")
+            If Not UserGetLabelDsc("ActivityDsc",Label) Then Label = Xperios.ViewModels.XperiosLanguage.GetLanguageString("ActivityDsc","Activity")
             Return Label
         End Get
     End Property
@@ -317,7 +317,7 @@ Public Class TeacherActivity_SelectTeacherActivitiesByTeacherViewModel
     Public ReadOnly Property Assessment_Label() As String
         Get
             Dim Label As String = ""
-            If Not UserGetLabelDsc("Assessment",Label) Then Label = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("Assessment","Assessment")
+            If Not UserGetLabelDsc("Assessment",Label) Then Label = Xperios.ViewModels.XperiosLanguage.GetLanguageString("Assessment","Assessment")
             Return Label
         End Get
     End Property
@@ -417,7 +417,7 @@ Public Class TeacherActivity_SelectTeacherActivitiesByTeacherViewModel
     Public ReadOnly Property AssessmentCode_Label() As String
         Get
             Dim Label As String = ""
-            If Not UserGetLabelDsc("AssessmentCode",Label) Then Label = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("AssessmentCode","Assessment Code")
+            If Not UserGetLabelDsc("AssessmentCode",Label) Then Label = Xperios.ViewModels.XperiosLanguage.GetLanguageString("AssessmentCode","Assessment Code")
             Return Label
         End Get
     End Property
@@ -490,7 +490,7 @@ Public Class TeacherActivity_SelectTeacherActivitiesByTeacherViewModel
     Public ReadOnly Property TeacherActivity_Label() As String
         Get
             Dim Label As String = ""
-            If Not UserGetLabelDsc("TeacherActivity",Label) Then Label = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("TeacherActivity","Teacher Activity")
+            If Not UserGetLabelDsc("TeacherActivity",Label) Then Label = Xperios.ViewModels.XperiosLanguage.GetLanguageString("TeacherActivity","Teacher Activity")
             Return Label
         End Get
     End Property

@@ -4,7 +4,7 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
 Partial Public Class TeacherContractViewModel
-    Inherits ListModifyItemBaseViewModel(Of TeacherContractModel, TeacherContractViewModel, LKTeacherContractModel, LKTeacherContractViewModel)
+    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' Wraps one teacher-contract row. Reads come from the full ItemModel when it is loaded and

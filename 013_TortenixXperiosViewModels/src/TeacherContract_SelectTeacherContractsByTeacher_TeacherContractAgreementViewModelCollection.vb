@@ -10,7 +10,7 @@ Public Class TeacherContract_SelectTeacherContractsByTeacher_TeacherContractAgre
 
   End Sub
 
-  Public Sub New(ParentContainerViewModel As Core.ViewModels.IContainerViewModel)
+  Public Sub New(ParentContainerViewModel As IContainerViewModel)
     ' Object is a container object and doesn't process Load/Save requests, and is not part of a parent model dependency
     ParentUpdateableViewModel = Nothing
     Me.ParentViewModel = Nothing
@@ -22,7 +22,7 @@ Public Class TeacherContract_SelectTeacherContractsByTeacher_TeacherContractAgre
   End Sub
 
 
-  Public Sub New(ParentUpdateableViewModel As IUpdateableViewModel, ParentContainerViewModel As Core.ViewModels.IContainerViewModel, Optional ParentViewModel As IUpdateableViewModel = Nothing)
+  Public Sub New(ParentUpdateableViewModel As IUpdateableViewModel, ParentContainerViewModel As IContainerViewModel, Optional ParentViewModel As IUpdateableViewModel = Nothing)
     ' Parent updatable object used to process Load/Save requests, and defines a parent model dependency
     Me.ParentUpdateableViewModel = ParentUpdateableViewModel
     ' Where no parent view model is defined, the view model is assumed to be the same

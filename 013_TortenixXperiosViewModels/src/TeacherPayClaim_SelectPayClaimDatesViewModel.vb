@@ -3,7 +3,7 @@ Imports Tortenix.Xperios.OpenAI
 Imports Tortenix.Xperios.Models
 
 Partial Public Class TeacherPayClaim_SelectPayClaimDatesViewModel
-    Inherits Core.ViewModels.ListItemBaseViewModel
+    Inherits ListItemBaseViewModel
 
     ''' <summary>
     ''' Reference to the container collection class
@@ -31,7 +31,7 @@ Partial Public Class TeacherPayClaim_SelectPayClaimDatesViewModel
     ''' <summary>
     ''' Reference to the (parent) updateable viewmodel
     ''' </summary>
-    Public ReadOnly Property ParentUpdateableViewModel As Core.ViewModels.IUpdateableViewModel
+    Public ReadOnly Property ParentUpdateableViewModel As IUpdateableViewModel
         Get
             ' The null-conditional returns Nothing when no parent collection is set, such as
             ' in design mode, instead of throwing.
@@ -42,7 +42,7 @@ Partial Public Class TeacherPayClaim_SelectPayClaimDatesViewModel
     ''' <summary>
     ''' Reference to the (parent) viewmodel container that can hold updateable viewmodels
     ''' </summary>
-    Public ReadOnly Property ParentContainerViewModel As Core.ViewModels.IContainerViewModel
+    Public ReadOnly Property ParentContainerViewModel As IContainerViewModel
         Get
             Return Me.ParentCollection?.ParentContainerViewModel
         End Get

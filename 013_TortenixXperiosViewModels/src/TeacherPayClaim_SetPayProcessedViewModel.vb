@@ -103,7 +103,7 @@ Public Class TeacherPayClaim_SetPayProcessedViewModel
             If UserGetLabelDsc("RowsUpdated", LabelDsc) Then
                 Return LabelDsc
             End If
-            Return Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("RowsUpdated", "Rows Updated")
+            Return Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("RowsUpdated", "Rows Updated")
         End Get
     End Property
     Public ReadOnly Property RowsUpdated_Visible As Boolean

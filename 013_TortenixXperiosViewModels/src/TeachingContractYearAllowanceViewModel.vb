@@ -2,7 +2,7 @@ Imports System.Threading.Tasks
 Imports Tortenix.Xperios.Core
 
 Partial Public Class TeachingContractYearAllowanceViewModel
-    Inherits Tortenix.Xperios.ViewModels.ListModifyItemBaseViewModel
+    Inherits ListModifyItemBaseViewModel
 
     ''' <summary>
     ''' View model for one row of tblTeachingContractYearAllowance. This is the typed parent link;
@@ -503,7 +503,7 @@ Partial Public Class TeachingContractYearAllowanceViewModel
     ''' </summary>
     Public Sub New(ParentCollection As TeachingContractYearAllowanceViewModelCollection, Attach As Boolean,
 ItemModel As Tortenix.Xperios.Core.IBaseModel,
-Optional ByVal LKViewModel As Tortenix.Xperios.ViewModels.ILKBaseViewModel = Nothing, Optional ByVal ComplexViewModel As Boolean = False)
+Optional ByVal LKViewModel As ILKBaseViewModel = Nothing, Optional ByVal ComplexViewModel As Boolean = False)
         Me.ParentListCollection = ParentCollection
         ' The null-conditional access allows a Nothing collection for a detached item, in which
         ' case the parent view model is Nothing as well.

@@ -6,7 +6,7 @@ Public Class TranslationLanguageViewModelCollection
     Inherits ListBaseViewModelCollection(Of TranslationLanguageViewModel)
 
 #Region " Constructors "
-    Public Sub New(ByVal RootViewModel As Tortenix.Xperios.ViewModels.IUpdateableViewModel,
+    Public Sub New(ByVal RootViewModel As IUpdateableViewModel,
                    ParentViewModel As IUpdateableViewModel,
                    Optional ByVal IsDependancyViewModel As Boolean = True)
         MyBase.New()

@@ -14,7 +14,7 @@ Imports Tortenix.Xperios.Shared.ViewModels
 ''' ItemModel, and the row and its parent list are flagged as modified.
 ''' </summary>
 Public Class TranslationLanguage_SelectByTranslationDscViewModel
-  Inherits Core.ViewModels.ListItemBaseViewModel
+  Inherits ListItemBaseViewModel
 
 
 #Region " ParentCollection "

@@ -5,7 +5,7 @@ Imports zendevio.ViewModels
 Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Shared.ViewModels
 
-Imports Tortenix.Xperios.Shared.ViewModels.XperiosLanguage
+Imports Tortenix.Xperios.ViewModels.XperiosLanguage
 
 Partial Public Class TuitionApplicantViewModel
 

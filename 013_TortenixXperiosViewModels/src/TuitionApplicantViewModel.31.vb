@@ -51,7 +51,7 @@ Public Partial Class TuitionApplicantViewModel
     Public ReadOnly Property ServiceType_OfferOpenPeriodText_Visible As Boolean
         Get
             ' check the field visibility passed in for field - default to notspecified
-            Select Case UserCodeCheckVisibility(fieldName:="ServiceType_OfferOpenPeriodText")
+            Select Case UserCodeCheckVisibility("ServiceType_OfferOpenPeriodText")
                 ' dont show this field - specifically set to hide from the code (UseField)
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
@@ -120,7 +120,7 @@ Public Partial Class TuitionApplicantViewModel
     Public ReadOnly Property ServiceType_OfferNotificationFrequency_Visible As Boolean
         Get
             ' check the field visibility passed in for field - default to notspecified
-            Select Case UserCodeCheckVisibility(fieldName:="ServiceType_OfferNotificationFrequency")
+            Select Case UserCodeCheckVisibility("ServiceType_OfferNotificationFrequency")
                 ' dont show this field - specifically set to hide from the code (UseField)
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
@@ -177,7 +177,7 @@ Public Partial Class TuitionApplicantViewModel
     Public ReadOnly Property ServiceType_DaysInvitesOpen_Visible As Boolean
         Get
             ' check the field visibility passed in for field - default to notspecified
-            Select Case UserCodeCheckVisibility(fieldName:="ServiceType_DaysInvitesOpen")
+            Select Case UserCodeCheckVisibility("ServiceType_DaysInvitesOpen")
                 ' dont show this field - specifically set to hide from the code (UseField)
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
@@ -230,7 +230,7 @@ Public Partial Class TuitionApplicantViewModel
     Public ReadOnly Property ServiceType_InviteOpenPeriodText_Visible As Boolean
         Get
             ' check the field visibility passed in for field - default to notspecified
-            Select Case UserCodeCheckVisibility(fieldName:="ServiceType_InviteOpenPeriodText")
+            Select Case UserCodeCheckVisibility("ServiceType_InviteOpenPeriodText")
                 ' dont show this field - specifically set to hide from the code (UseField)
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
@@ -292,7 +292,7 @@ Public Partial Class TuitionApplicantViewModel
     Public ReadOnly Property ServiceType_InviteNotificationFrequency_Visible As Boolean
         Get
             ' check the field visibility passed in for field - default to notspecified
-            Select Case UserCodeCheckVisibility(fieldName:="ServiceType_InviteNotificationFrequency")
+            Select Case UserCodeCheckVisibility("ServiceType_InviteNotificationFrequency")
                 ' dont show this field - specifically set to hide from the code (UseField)
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
@@ -345,7 +345,7 @@ Public Partial Class TuitionApplicantViewModel
     Public ReadOnly Property ServiceType_Manager_Visible As Boolean
         Get
             ' check the field visibility passed in for field - default to notspecified
-            Select Case UserCodeCheckVisibility(fieldName:="ServiceType_Manager")
+            Select Case UserCodeCheckVisibility("ServiceType_Manager")
                 ' dont show this field - specifically set to hide from the code (UseField)
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
@@ -404,7 +404,7 @@ Public Partial Class TuitionApplicantViewModel
     Public ReadOnly Property ServiceType_AssistantManager_Visible As Boolean
         Get
             ' check the field visibility passed in for field - default to notspecified
-            Select Case UserCodeCheckVisibility(fieldName:="ServiceType_AssistantManager")
+            Select Case UserCodeCheckVisibility("ServiceType_AssistantManager")
                 ' dont show this field - specifically set to hide from the code (UseField)
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
@@ -483,7 +483,7 @@ Public Partial Class TuitionApplicantViewModel
     Public ReadOnly Property ServiceType_BookingType_Visible As Boolean
         Get
             ' check the field visibility passed in for field - default to notspecified
-            Select Case UserCodeCheckVisibility(fieldName:="ServiceType_BookingType")
+            Select Case UserCodeCheckVisibility("ServiceType_BookingType")
                 ' dont show this field - specifically set to hide from the code (UseField)
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
@@ -527,7 +527,7 @@ Public Partial Class TuitionApplicantViewModel
     Public ReadOnly Property ServiceType_BookingType_Individual_Visible As Boolean
         Get
             ' check the field visibility passed in for field - default to notspecified
-            Select Case UserCodeCheckVisibility(fieldName:="ServiceType_BookingType_Individual")
+            Select Case UserCodeCheckVisibility("ServiceType_BookingType_Individual")
                 ' dont show this field - specifically set to hide from the code (UseField)
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
@@ -554,7 +554,7 @@ Public Partial Class TuitionApplicantViewModel
     Public ReadOnly Property ServiceType_BookingType_Groups_Visible As Boolean
         Get
             ' check the field visibility passed in for field - default to notspecified
-            Select Case UserCodeCheckVisibility(fieldName:="ServiceType_BookingType_Groups")
+            Select Case UserCodeCheckVisibility("ServiceType_BookingType_Groups")
                 ' dont show this field - specifically set to hide from the code (UseField)
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
@@ -581,7 +581,7 @@ Public Partial Class TuitionApplicantViewModel
     Public ReadOnly Property ServiceType_BookingType_List_Visible As Boolean
         Get
             ' check the field visibility passed in for field - default to notspecified
-            Select Case UserCodeCheckVisibility(fieldName:="ServiceType_BookingType_List")
+            Select Case UserCodeCheckVisibility("ServiceType_BookingType_List")
                 ' dont show this field - specifically set to hide from the code (UseField)
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
@@ -623,7 +623,7 @@ Public Partial Class TuitionApplicantViewModel
     Public ReadOnly Property ServiceType_DelegateType1_Visible As Boolean
         Get
             ' check the field visibility passed in for field - default to notspecified
-            Select Case UserCodeCheckVisibility(fieldName:="ServiceType_DelegateType1")
+            Select Case UserCodeCheckVisibility("ServiceType_DelegateType1")
                 ' dont show this field - specifically set to hide from the code (UseField)
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
@@ -683,7 +683,7 @@ Public Partial Class TuitionApplicantViewModel
     Public ReadOnly Property ServiceType_DelegateType2_Visible As Boolean
         Get
             ' check the field visibility passed in for field - default to notspecified
-            Select Case UserCodeCheckVisibility(fieldName:="ServiceType_DelegateType2")
+            Select Case UserCodeCheckVisibility("ServiceType_DelegateType2")
                 ' dont show this field - specifically set to hide from the code (UseField)
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
@@ -742,7 +742,7 @@ Public Partial Class TuitionApplicantViewModel
     Public ReadOnly Property ServiceType_DelegateType3_Visible As Boolean
         Get
             ' check the field visibility passed in for field - default to notspecified
-            Select Case UserCodeCheckVisibility(fieldName:="ServiceType_DelegateType3")
+            Select Case UserCodeCheckVisibility("ServiceType_DelegateType3")
                 ' dont show this field - specifically set to hide from the code (UseField)
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
@@ -800,7 +800,7 @@ Public Partial Class TuitionApplicantViewModel
     Public ReadOnly Property ServiceType_DelegateType4_Visible As Boolean
         Get
             ' check the field visibility passed in for field - default to notspecified
-            Select Case UserCodeCheckVisibility(fieldName:="ServiceType_DelegateType4")
+            Select Case UserCodeCheckVisibility("ServiceType_DelegateType4")
                 ' dont show this field - specifically set to hide from the code (UseField)
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
@@ -863,7 +863,7 @@ Public Partial Class TuitionApplicantViewModel
     Public ReadOnly Property ServiceType_ShowInCatalog_Visible As Boolean
         Get
             ' check the field visibility passed in for field - default to notspecified
-            Select Case UserCodeCheckVisibility(fieldName:="ServiceType_ShowInCatalog")
+            Select Case UserCodeCheckVisibility("ServiceType_ShowInCatalog")
                 ' dont show this field - specifically set to hide from the code (UseField)
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
@@ -916,7 +916,7 @@ Public Partial Class TuitionApplicantViewModel
     Public ReadOnly Property ServiceType_NoteOfInterestArea_Visible As Boolean
         Get
             ' check the field visibility passed in for field - default to notspecified
-            Select Case UserCodeCheckVisibility(fieldName:="ServiceType_NoteOfInterestArea")
+            Select Case UserCodeCheckVisibility("ServiceType_NoteOfInterestArea")
                 ' dont show this field - specifically set to hide from the code (UseField)
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
@@ -978,7 +978,7 @@ Public Partial Class TuitionApplicantViewModel
     Public ReadOnly Property ServiceType_RequestAdditionalContactsIfAdult_Visible As Boolean
         Get
             ' check the field visibility passed in for field - default to notspecified
-            Select Case UserCodeCheckVisibility(fieldName:="ServiceType_RequestAdditionalContactsIfAdult")
+            Select Case UserCodeCheckVisibility("ServiceType_RequestAdditionalContactsIfAdult")
                 ' dont show this field - specifically set to hide from the code (UseField)
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
@@ -1056,7 +1056,7 @@ Public Partial Class TuitionApplicantViewModel
     Public ReadOnly Property ServiceType_MultiActivityDiscountType_Visible As Boolean
         Get
             ' check the field visibility passed in for field - default to notspecified
-            Select Case UserCodeCheckVisibility(fieldName:="ServiceType_MultiActivityDiscountType")
+            Select Case UserCodeCheckVisibility("ServiceType_MultiActivityDiscountType")
                 ' dont show this field - specifically set to hide from the code (UseField)
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
@@ -1101,7 +1101,7 @@ Public Partial Class TuitionApplicantViewModel
     Public ReadOnly Property ServiceType_MultiActivityDiscountType_None_Visible As Boolean
         Get
             ' check the field visibility passed in for field - default to notspecified
-            Select Case UserCodeCheckVisibility(fieldName:="ServiceType_MultiActivityDiscountType_None")
+            Select Case UserCodeCheckVisibility("ServiceType_MultiActivityDiscountType_None")
                 ' dont show this field - specifically set to hide from the code (UseField)
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
@@ -1127,7 +1127,7 @@ Public Partial Class TuitionApplicantViewModel
     Public ReadOnly Property ServiceType_MultiActivityDiscountType_Percentage_Visible As Boolean
         Get
             ' check the field visibility passed in for field - default to notspecified
-            Select Case UserCodeCheckVisibility(fieldName:="ServiceType_MultiActivityDiscountType_Percentage")
+            Select Case UserCodeCheckVisibility("ServiceType_MultiActivityDiscountType_Percentage")
                 ' dont show this field - specifically set to hide from the code (UseField)
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
@@ -1153,7 +1153,7 @@ Public Partial Class TuitionApplicantViewModel
     Public ReadOnly Property ServiceType_MultiActivityDiscountType_Value_Visible As Boolean
         Get
             ' check the field visibility passed in for field - default to notspecified
-            Select Case UserCodeCheckVisibility(fieldName:="ServiceType_MultiActivityDiscountType_Value")
+            Select Case UserCodeCheckVisibility("ServiceType_MultiActivityDiscountType_Value")
                 ' dont show this field - specifically set to hide from the code (UseField)
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
@@ -1208,7 +1208,7 @@ Public Partial Class TuitionApplicantViewModel
     Public ReadOnly Property ServiceType_MultiActivityDiscountValue_Visible As Boolean
         Get
             ' check the field visibility passed in for field - default to notspecified
-            Select Case UserCodeCheckVisibility(fieldName:="ServiceType_MultiActivityDiscountValue")
+            Select Case UserCodeCheckVisibility("ServiceType_MultiActivityDiscountValue")
                 ' dont show this field - specifically set to hide from the code (UseField)
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False

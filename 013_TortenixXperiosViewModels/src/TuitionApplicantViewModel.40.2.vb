@@ -434,7 +434,7 @@ Partial Public Class TuitionApplicantViewModel
             Dim labelDsc As String = ""
             If UserGetLabelDsc(NameOf(TeacherID_BOPAExpires), labelDsc) = False Then
                 'Xperios's BOPAExpires
-                labelDsc = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("BOPAExpires", "BOPAExpires")
+                labelDsc = Xperios.ViewModels.XperiosLanguage.GetLanguageString("BOPAExpires", "BOPAExpires")
             End If
             Return labelDsc
         End Get
@@ -523,7 +523,7 @@ Partial Public Class TuitionApplicantViewModel
             ' key.
             If UserGetLabelDsc(NameOf(TeacherID_BOPALocalAuthority), labelDsc) = False Then
                 'Xperios's BOPALocalAuthority
-                labelDsc = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("BOPALocalAuthority", "BOPALocal Authority")
+                labelDsc = Xperios.ViewModels.XperiosLanguage.GetLanguageString("BOPALocalAuthority", "BOPALocal Authority")
             End If
             Return labelDsc
         End Get

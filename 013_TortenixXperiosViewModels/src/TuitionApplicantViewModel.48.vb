@@ -502,7 +502,7 @@ Public Partial Class TuitionApplicantViewModel
     ''' centre-, school- or home-based. Subsidies apply only to school-based tuition. All other
     ''' lookups go to the base class.
     ''' </summary>
-    Public Overrides Function FilterLookup(Of T)(LKName As String, LKList As List(Of T)) As List(Of T)
+    Public Overrides Function FilterLookup(Of T As ILKBaseViewModel)(LKName As String, LKList As List(Of T)) As List(Of T)
 
         Select Case LKName
             Case "ActivityRate"

@@ -6,7 +6,7 @@ Imports System.ComponentModel
 Imports Tortenix.Xperios.Shared.ViewModels
 Imports System.Text.Json.Serialization
 Imports Tortenix.Xperios.Models
-Imports Tortenix.Xperios.Shared.ViewModels.XperiosLanguage
+Imports Tortenix.Xperios.ViewModels.XperiosLanguage
 Imports System.Data.Common
 Imports Tortenix.Core
 Imports System.Text.Json

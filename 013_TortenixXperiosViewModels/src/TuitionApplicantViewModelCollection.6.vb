@@ -4,7 +4,7 @@ Imports Tortenix.Xperios.Models
 Imports System.Runtime.CompilerServices
 
 Partial Public Class TuitionApplicantViewModelCollection
-  Inherits PupilActivityViewModelCollectionBase
+  Inherits PupilActivityViewModelCollection
 
   ''' <summary>
   ''' Replaces or extends the list with the applicants for one additional-information form. A failed

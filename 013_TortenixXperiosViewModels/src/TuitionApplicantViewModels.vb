@@ -54,7 +54,7 @@ Partial Public Class TuitionApplicantViewModel
         Get
             Dim sResult As String = ""
             If Not UserGetLabelDsc("TransferedFrom_VATRate", sResult) Then
-                sResult = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("VATRate", "VATRate")
+                sResult = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("VATRate", "VATRate")
             End If
 
             Return sResult
@@ -122,7 +122,7 @@ Partial Public Class TuitionApplicantViewModel
         Get
             Dim sResult As String = ""
             If Not UserGetLabelDsc("TransferedFrom_Fee", sResult) Then
-                sResult = Tortenix.Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("Fee", "Fee")
+                sResult = Tortenix.Xperios.ViewModels.XperiosLanguage.GetLanguageString("Fee", "Fee")
             End If
 
             Return sResult

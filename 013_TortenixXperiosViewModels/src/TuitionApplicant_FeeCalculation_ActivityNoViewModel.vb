@@ -7,7 +7,7 @@ Imports Tortenix.Xperios.Models
 ''' _Formatted where the display text differs from the raw value.
 ''' </summary>
 Public Class TuitionApplicant_FeeCalculation_ActivityNoViewModel
-    Inherits Tortenix.Xperios.ViewModels.ListItemBaseViewModel
+    Inherits ListItemBaseViewModel
 
     ''' <summary>
     ''' With Attach True the item adds itself to the parent's VmList here, so a caller must not add

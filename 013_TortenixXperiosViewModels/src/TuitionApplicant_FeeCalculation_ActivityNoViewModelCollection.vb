@@ -2,7 +2,7 @@
 ''' The ViewModel to Hold the TuitionApplicant_FeeCalculation_ActivityNoModel List
 ''' </summary>
 Public Class TuitionApplicant_FeeCalculation_ActivityNoViewModelCollection
-    Inherits Core.ListBaseViewModelCollection(Of TuitionApplicant_FeeCalculation_ActivityNoViewModel)
+    Inherits ListBaseViewModelCollection(Of TuitionApplicant_FeeCalculation_ActivityNoViewModel)
 
     ''' <summary>
     ''' Used when the List Collection is a root collection
@@ -19,8 +19,8 @@ Public Class TuitionApplicant_FeeCalculation_ActivityNoViewModelCollection
     ''' <summary>
     ''' Use when the list collection contains List Items which a Child of Another record
     ''' </summary>
-    Public Sub New(ByVal RootViewModel As Core.IUpdateableViewModel,
-                   ByVal ParentViewModel As Core.IUpdateableViewModel)
+    Public Sub New(ByVal RootViewModel As IUpdateableViewModel,
+                   ByVal ParentViewModel As IUpdateableViewModel)
         ' Root and parent are set before InitialiseViewModel runs, so initialisation sees them.
         Me.SetRootViewModel(RootViewModel)
         Me.ParentViewModel = ParentViewModel

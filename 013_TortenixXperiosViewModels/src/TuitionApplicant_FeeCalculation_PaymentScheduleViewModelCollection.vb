@@ -1,7 +1,7 @@
 Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 Public Class TuitionApplicant_FeeCalculation_PaymentScheduleViewModelCollection
-    Inherits Tortenix.Xperios.ViewModels.ListBaseViewModelCollection(Of TuitionApplicant_FeeCalculation_PaymentScheduleViewModel)
+    Inherits ListBaseViewModelCollection(Of TuitionApplicant_FeeCalculation_PaymentScheduleViewModel)
 
     Public Sub New()
         Me.IsDependancyViewModel = False

@@ -104,7 +104,7 @@ Public Class TuitionApplicant_SelectAssociatedHiresViewModel
             ' User-supplied label text wins. Otherwise the language table is asked, with the
             ' English text as its fallback.
             If UserGetLabelDsc("DateProvided", Str) = False Then
-                Str = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("DateProvided", "Date Provided")
+                Str = Xperios.ViewModels.XperiosLanguage.GetLanguageString("DateProvided", "Date Provided")
             End If
             Return Str
         End Get
@@ -226,7 +226,7 @@ Public Class TuitionApplicant_SelectAssociatedHiresViewModel
         Get
             Dim Str As String = ""
             If UserGetLabelDsc("DateReturnDue", Str) = False Then
-                Str = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("DateReturnDue", "Date Return Due")
+                Str = Xperios.ViewModels.XperiosLanguage.GetLanguageString("DateReturnDue", "Date Return Due")
             End If
             Return Str
         End Get
@@ -336,7 +336,7 @@ Public Class TuitionApplicant_SelectAssociatedHiresViewModel
         Get
             Dim Str As String = ""
             If UserGetLabelDsc("DateReturned", Str) = False Then
-                Str = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("DateReturned", "Date Returned")
+                Str = Xperios.ViewModels.XperiosLanguage.GetLanguageString("DateReturned", "Date Returned")
             End If
             Return Str
         End Get
@@ -425,7 +425,7 @@ Public Class TuitionApplicant_SelectAssociatedHiresViewModel
         Get
             Dim Str As String = ""
             If UserGetLabelDsc("Make", Str) = False Then
-                Str = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("Make", "Make")
+                Str = Xperios.ViewModels.XperiosLanguage.GetLanguageString("Make", "Make")
             End If
             Return Str
         End Get
@@ -494,7 +494,7 @@ Public Class TuitionApplicant_SelectAssociatedHiresViewModel
         Get
             Dim Str As String = ""
             If UserGetLabelDsc("Model", Str) = False Then
-                Str = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("Model", "Model")
+                Str = Xperios.ViewModels.XperiosLanguage.GetLanguageString("Model", "Model")
             End If
             Return Str
         End Get
@@ -562,7 +562,7 @@ Public Class TuitionApplicant_SelectAssociatedHiresViewModel
         Get
             Dim Str As String = ""
             If UserGetLabelDsc("RefID", Str) = False Then
-                Str = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("RefID", "Ref ID")
+                Str = Xperios.ViewModels.XperiosLanguage.GetLanguageString("RefID", "Ref ID")
             End If
             Return Str
         End Get
@@ -630,7 +630,7 @@ Public Class TuitionApplicant_SelectAssociatedHiresViewModel
         Get
             Dim Str As String = ""
             If UserGetLabelDsc("ResourceDsc", Str) = False Then
-                Str = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ResourceDsc", "Resource")
+                Str = Xperios.ViewModels.XperiosLanguage.GetLanguageString("ResourceDsc", "Resource")
             End If
             Return Str
         End Get
@@ -701,7 +701,7 @@ Public Class TuitionApplicant_SelectAssociatedHiresViewModel
         Get
             Dim Str As String = ""
             If UserGetLabelDsc("ResourceGroupDsc", Str) = False Then
-                Str = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ResourceGroupDsc", "Resource Group")
+                Str = Xperios.ViewModels.XperiosLanguage.GetLanguageString("ResourceGroupDsc", "Resource Group")
             End If
             Return Str
         End Get
@@ -773,7 +773,7 @@ Public Class TuitionApplicant_SelectAssociatedHiresViewModel
         Get
             Dim Str As String = ""
             If UserGetLabelDsc("ResourceStatus", Str) = False Then
-                Str = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ResourceStatus", "Resource Status")
+                Str = Xperios.ViewModels.XperiosLanguage.GetLanguageString("ResourceStatus", "Resource Status")
             End If
             Return Str
         End Get
@@ -844,7 +844,7 @@ Public Class TuitionApplicant_SelectAssociatedHiresViewModel
         Get
             Dim Str As String = ""
             If UserGetLabelDsc("ResourceTypeDsc", Str) = False Then
-                Str = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ResourceTypeDsc", "Resource Type")
+                Str = Xperios.ViewModels.XperiosLanguage.GetLanguageString("ResourceTypeDsc", "Resource Type")
             End If
             Return Str
         End Get
@@ -885,7 +885,7 @@ Public Class TuitionApplicant_SelectAssociatedHiresViewModel
     ''' <summary>
     ''' Returns Nothing for a row that has no parent collection, as in design mode.
     ''' </summary>
-    Public ReadOnly Property ParentUpdateableViewModel As Core.ViewModels.IUpdateableViewModel
+    Public ReadOnly Property ParentUpdateableViewModel As IUpdateableViewModel
         Get
             ' The null check is needed because a design-mode row never receives a parent
             ' collection.
@@ -894,7 +894,7 @@ Public Class TuitionApplicant_SelectAssociatedHiresViewModel
         End Get
     End Property
 
-    Public ReadOnly Property ParentContainerViewModel As Core.ViewModels.IContainerViewModel
+    Public ReadOnly Property ParentContainerViewModel As IContainerViewModel
         Get
             ' The same null rule applies as for ParentUpdateableViewModel.
             If ParentCollection Is Nothing Then Return Nothing

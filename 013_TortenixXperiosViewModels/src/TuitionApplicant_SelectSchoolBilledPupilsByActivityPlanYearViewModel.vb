@@ -10,7 +10,7 @@ Imports Tortenix.Xperios.Shared.ViewModels
 ''' change notifications will not line up.
 ''' </summary>
 Public Class TuitionApplicant_SelectSchoolBilledPupilsByActivityPlanYearViewModel
-  Inherits Core.ViewModels.ListItemBaseViewModel
+  Inherits ListItemBaseViewModel
   ''' <summary>
   ''' Provides a typed reference to the parent view models collection
   ''' </summary>
@@ -101,16 +101,16 @@ Public Class TuitionApplicant_SelectSchoolBilledPupilsByActivityPlanYearViewMode
       ' The user-code result decides first. Only UseDefault falls back to the built-in rule, and
       ' any unexpected value hides the field.
       Select Case UserCodeCheckVisibility("ActivityPlanType")
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NoVisible
+        Case TortenixCoreEnums.CheckVisibilityEnum.NoVisible
           Return False
 
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+        Case TortenixCoreEnums.CheckVisibilityEnum.Visible
           Return True
 
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
+        Case TortenixCoreEnums.CheckVisibilityEnum.UseDefault
 					' In View mode an empty value is hidden. In any other mode the field is shown
 					' even when blank, so it can be filled in.
-					If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+					If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
 						' In VB, Nothing = "" is True, so a missing model or a Nothing value also
 						' hides the field.
 						If ActivityPlanType = "" Then Return False
@@ -247,14 +247,14 @@ Public Class TuitionApplicant_SelectSchoolBilledPupilsByActivityPlanYearViewMode
   Public ReadOnly Property FinishDate_Visible As Boolean
     Get
       Select Case UserCodeCheckVisibility("FinishDate")
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NoVisible
+        Case TortenixCoreEnums.CheckVisibilityEnum.NoVisible
           Return False
 
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+        Case TortenixCoreEnums.CheckVisibilityEnum.Visible
           Return True
 
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
-					If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+        Case TortenixCoreEnums.CheckVisibilityEnum.UseDefault
+					If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
 						' For dates, "empty" means no value. In View mode a missing date hides the
 						' field.
 						If Not FinishDate.HasValue Then Return False
@@ -335,14 +335,14 @@ Public Class TuitionApplicant_SelectSchoolBilledPupilsByActivityPlanYearViewMode
   Public ReadOnly Property LeaveReasonDsc_Visible As Boolean
     Get
       Select Case UserCodeCheckVisibility("LeaveReasonDsc")
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NoVisible
+        Case TortenixCoreEnums.CheckVisibilityEnum.NoVisible
           Return False
 
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+        Case TortenixCoreEnums.CheckVisibilityEnum.Visible
           Return True
 
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
-					If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+        Case TortenixCoreEnums.CheckVisibilityEnum.UseDefault
+					If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
 						If LeaveReasonDsc = "" Then Return False
 					End If
 					Return True
@@ -419,14 +419,14 @@ Public Class TuitionApplicant_SelectSchoolBilledPupilsByActivityPlanYearViewMode
   Public ReadOnly Property PupilFirstName_Visible As Boolean
     Get
       Select Case UserCodeCheckVisibility("PupilFirstName")
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NoVisible
+        Case TortenixCoreEnums.CheckVisibilityEnum.NoVisible
           Return False
 
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+        Case TortenixCoreEnums.CheckVisibilityEnum.Visible
           Return True
 
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
-					If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+        Case TortenixCoreEnums.CheckVisibilityEnum.UseDefault
+					If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
 						If PupilFirstName = "" Then Return False
 					End If
 					Return True
@@ -503,14 +503,14 @@ Public Class TuitionApplicant_SelectSchoolBilledPupilsByActivityPlanYearViewMode
   Public ReadOnly Property PupilLastName_Visible As Boolean
     Get
       Select Case UserCodeCheckVisibility("PupilLastName")
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NoVisible
+        Case TortenixCoreEnums.CheckVisibilityEnum.NoVisible
           Return False
 
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+        Case TortenixCoreEnums.CheckVisibilityEnum.Visible
           Return True
 
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
-					If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+        Case TortenixCoreEnums.CheckVisibilityEnum.UseDefault
+					If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
 						If PupilLastName = "" Then Return False
 					End If
 					Return True
@@ -586,14 +586,14 @@ Public Class TuitionApplicant_SelectSchoolBilledPupilsByActivityPlanYearViewMode
   Public ReadOnly Property PupilSchoolClass_Visible As Boolean
     Get
       Select Case UserCodeCheckVisibility("PupilSchoolClass")
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NoVisible
+        Case TortenixCoreEnums.CheckVisibilityEnum.NoVisible
           Return False
 
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+        Case TortenixCoreEnums.CheckVisibilityEnum.Visible
           Return True
 
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
-					If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+        Case TortenixCoreEnums.CheckVisibilityEnum.UseDefault
+					If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
 						If PupilSchoolClass = "" Then Return False
 					End If
 					Return True
@@ -669,14 +669,14 @@ Public Class TuitionApplicant_SelectSchoolBilledPupilsByActivityPlanYearViewMode
   Public ReadOnly Property PupilSchoolYear_Visible As Boolean
     Get
       Select Case UserCodeCheckVisibility("PupilSchoolYear")
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NoVisible
+        Case TortenixCoreEnums.CheckVisibilityEnum.NoVisible
           Return False
 
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+        Case TortenixCoreEnums.CheckVisibilityEnum.Visible
           Return True
 
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
-					If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+        Case TortenixCoreEnums.CheckVisibilityEnum.UseDefault
+					If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
 						If PupilSchoolYear = "" Then Return False
 					End If
 					Return True
@@ -794,14 +794,14 @@ Public Class TuitionApplicant_SelectSchoolBilledPupilsByActivityPlanYearViewMode
   Public ReadOnly Property StartDate_Visible As Boolean
     Get
       Select Case UserCodeCheckVisibility("StartDate")
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NoVisible
+        Case TortenixCoreEnums.CheckVisibilityEnum.NoVisible
           Return False
 
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+        Case TortenixCoreEnums.CheckVisibilityEnum.Visible
           Return True
 
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
-					If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+        Case TortenixCoreEnums.CheckVisibilityEnum.UseDefault
+					If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
 						If Not StartDate.HasValue Then Return False
 					End If
 					Return True
@@ -877,14 +877,14 @@ Public Class TuitionApplicant_SelectSchoolBilledPupilsByActivityPlanYearViewMode
   Public ReadOnly Property Status_Visible As Boolean
     Get
       Select Case UserCodeCheckVisibility("Status")
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NoVisible
+        Case TortenixCoreEnums.CheckVisibilityEnum.NoVisible
           Return False
 
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+        Case TortenixCoreEnums.CheckVisibilityEnum.Visible
           Return True
 
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
-					If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+        Case TortenixCoreEnums.CheckVisibilityEnum.UseDefault
+					If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
 						If Status = "" Then Return False
 					End If
 					Return True
@@ -963,14 +963,14 @@ Public Class TuitionApplicant_SelectSchoolBilledPupilsByActivityPlanYearViewMode
   Public ReadOnly Property SubjectDsc_Visible As Boolean
     Get
       Select Case UserCodeCheckVisibility("SubjectDsc")
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NoVisible
+        Case TortenixCoreEnums.CheckVisibilityEnum.NoVisible
           Return False
 
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+        Case TortenixCoreEnums.CheckVisibilityEnum.Visible
           Return True
 
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
-					If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.View Then
+        Case TortenixCoreEnums.CheckVisibilityEnum.UseDefault
+					If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
 						If SubjectDsc = "" Then Return False
 					End If
 					Return True
@@ -1046,14 +1046,14 @@ Public Class TuitionApplicant_SelectSchoolBilledPupilsByActivityPlanYearViewMode
   Public ReadOnly Property TuitionApplicant_Visible() As Boolean
     Get
       Select Case UserCodeCheckVisibility("TuitionApplicant")
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NoVisible
+        Case TortenixCoreEnums.CheckVisibilityEnum.NoVisible
           Return False
 
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Visible
+        Case TortenixCoreEnums.CheckVisibilityEnum.Visible
           Return True
 
         ' Under UseDefault this field is shown in every view mode, with no empty-value check.
-        Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.UseDefault
+        Case TortenixCoreEnums.CheckVisibilityEnum.UseDefault
 					Dim MyViewMode As Core.ViewModels.TortenixCoreEnums.ViewModeEnum = ViewMode
           Return True
 
@@ -1077,7 +1077,7 @@ Public Class TuitionApplicant_SelectSchoolBilledPupilsByActivityPlanYearViewMode
     End Get
   End Property
 
-  Public ReadOnly Property ParentUpdateableViewModel() As Core.ViewModels.IUpdateableViewModel
+  Public ReadOnly Property ParentUpdateableViewModel() As IUpdateableViewModel
     Get
       ' Returns Nothing for a row with no parent collection, which includes every row built in
       ' design mode.
@@ -1089,7 +1089,7 @@ Public Class TuitionApplicant_SelectSchoolBilledPupilsByActivityPlanYearViewMode
     End Get
   End Property
 
-  Public ReadOnly Property ParentContainerViewModel() As Core.ViewModels.IContainerViewModel
+  Public ReadOnly Property ParentContainerViewModel() As IContainerViewModel
     Get
       If ParentCollection Is Nothing Then
         Return Nothing

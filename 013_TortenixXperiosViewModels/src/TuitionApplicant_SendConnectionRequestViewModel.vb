@@ -85,7 +85,7 @@ Public Class TuitionApplicant_SendConnectionRequestViewModel
             ' user-defined label exists. Only when it returns False is the language string looked
             ' up, keyed by the property name with the display text passed alongside.
             If (Me.UserGetLabelDsc("ActivityPlanDsc", strTemp) = False) Then
-                strTemp = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ActivityPlanDsc", "Activity Plan")
+                strTemp = Xperios.ViewModels.XperiosLanguage.GetLanguageString("ActivityPlanDsc", "Activity Plan")
             End If
             Return strTemp
         End Get
@@ -162,7 +162,7 @@ Public Class TuitionApplicant_SendConnectionRequestViewModel
         Get
             Dim strTemp As String = ""
             If (Me.UserGetLabelDsc("BusinessName", strTemp) = False) Then
-                strTemp = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("BusinessName", "Business Name")
+                strTemp = Xperios.ViewModels.XperiosLanguage.GetLanguageString("BusinessName", "Business Name")
             End If
             Return strTemp
         End Get
@@ -229,7 +229,7 @@ Public Class TuitionApplicant_SendConnectionRequestViewModel
         Get
             Dim strTemp As String = ""
             If (Me.UserGetLabelDsc("BusinessTelNo", strTemp) = False) Then
-                strTemp = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("BusinessTelNo", "Business Tel No")
+                strTemp = Xperios.ViewModels.XperiosLanguage.GetLanguageString("BusinessTelNo", "Business Tel No")
             End If
             Return strTemp
         End Get
@@ -294,7 +294,7 @@ Public Class TuitionApplicant_SendConnectionRequestViewModel
         Get
             Dim strTemp As String = ""
             If (Me.UserGetLabelDsc("FromEmail", strTemp) = False) Then
-                strTemp = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("FromEmail", "From Email")
+                strTemp = Xperios.ViewModels.XperiosLanguage.GetLanguageString("FromEmail", "From Email")
             End If
             Return strTemp
         End Get
@@ -360,7 +360,7 @@ Public Class TuitionApplicant_SendConnectionRequestViewModel
         Get
             Dim strTemp As String = ""
             If (Me.UserGetLabelDsc("ParentGuardianEmail", strTemp) = False) Then
-                strTemp = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ParentGuardianEmail", "Parent Guardian Email")
+                strTemp = Xperios.ViewModels.XperiosLanguage.GetLanguageString("ParentGuardianEmail", "Parent Guardian Email")
             End If
             Return strTemp
         End Get
@@ -425,7 +425,7 @@ Public Class TuitionApplicant_SendConnectionRequestViewModel
         Get
             Dim strTemp As String = ""
             If (Me.UserGetLabelDsc("PupilFirstName", strTemp) = False) Then
-                strTemp = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("PupilFirstName", "Pupil First Name")
+                strTemp = Xperios.ViewModels.XperiosLanguage.GetLanguageString("PupilFirstName", "Pupil First Name")
             End If
             Return strTemp
         End Get
@@ -490,7 +490,7 @@ Public Class TuitionApplicant_SendConnectionRequestViewModel
         Get
             Dim strTemp As String = ""
             If (Me.UserGetLabelDsc("PupilLastName", strTemp) = False) Then
-                strTemp = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("PupilLastName", "Pupil Last Name")
+                strTemp = Xperios.ViewModels.XperiosLanguage.GetLanguageString("PupilLastName", "Pupil Last Name")
             End If
             Return strTemp
         End Get
@@ -555,7 +555,7 @@ Public Class TuitionApplicant_SendConnectionRequestViewModel
         Get
             Dim strTemp As String = ""
             If (Me.UserGetLabelDsc("ReplyEmail", strTemp) = False) Then
-                strTemp = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("ReplyEmail", "Reply Email")
+                strTemp = Xperios.ViewModels.XperiosLanguage.GetLanguageString("ReplyEmail", "Reply Email")
             End If
             Return strTemp
         End Get
@@ -620,7 +620,7 @@ Public Class TuitionApplicant_SendConnectionRequestViewModel
         Get
             Dim strTemp As String = ""
             If (Me.UserGetLabelDsc("SchoolName", strTemp) = False) Then
-                strTemp = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("SchoolName", "School Name")
+                strTemp = Xperios.ViewModels.XperiosLanguage.GetLanguageString("SchoolName", "School Name")
             End If
             Return strTemp
         End Get
@@ -689,7 +689,7 @@ Public Class TuitionApplicant_SendConnectionRequestViewModel
         Get
             Dim strTemp As String = ""
             If (Me.UserGetLabelDsc("TuitionApplicant", strTemp) = False) Then
-                strTemp = Xperios.Shared.ViewModels.XperiosLanguage.GetLanguageString("TuitionApplicant", "Tuition Applicant")
+                strTemp = Xperios.ViewModels.XperiosLanguage.GetLanguageString("TuitionApplicant", "Tuition Applicant")
             End If
             Return strTemp
         End Get

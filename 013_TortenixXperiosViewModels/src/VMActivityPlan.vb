@@ -6,7 +6,7 @@ Imports Tortenix.Xperios.Core.HelperFunctions
 Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
-Partial Public Class VMActivityPlan
+Partial Public Class ActivityPlanViewModelCollection
   Inherits ListBaseViewModelCollection(Of ActivityPlanViewModel)
   Implements IHelpPopup
   Implements IActivityClientViewModel

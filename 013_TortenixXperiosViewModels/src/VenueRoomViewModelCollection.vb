@@ -7,7 +7,7 @@ Imports Tortenix.Xperios.Models
 ''' VmList, and saves push changes to the server.
 ''' </summary>
 Public Class VenueRoomViewModelCollection
-    Inherits Tortenix.Xperios.ViewModels.ListBaseViewModelCollection(Of VenueRoomViewModel)
+    Inherits ListBaseViewModelCollection(Of VenueRoomViewModel)
 
     ''' <summary>
     ''' IsDependancyViewModel defaults to True, so lookups are only loaded when a caller passes

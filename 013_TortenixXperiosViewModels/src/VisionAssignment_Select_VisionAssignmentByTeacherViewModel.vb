@@ -1,7 +1,7 @@
 Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Shared.ViewModels
 Partial Public Class VisionAssignment_Select_VisionAssignmentByTeacherViewModel
-   Inherits Core.ViewModels.ListItemBaseViewModel
+   Inherits ListItemBaseViewModel
 
 #Region "ParentCollection Shared"
    Public Shadows ReadOnly Property ParentCollection As VisionAssignment_Select_VisionAssignmentByTeacherViewModelCollection
@@ -89,10 +89,10 @@ Partial Public Class VisionAssignment_Select_VisionAssignmentByTeacherViewModel
    Public ReadOnly Property Moderator_Visible As Boolean
       Get
          Select Case Me.UserCodeCheckVisibility("Moderator")
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.FALSE : Return False
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.TRUE : Return True
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NOTSET
-               If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+            Case TortenixCoreEnums.CheckVisibilityEnum.FALSE : Return False
+            Case TortenixCoreEnums.CheckVisibilityEnum.TRUE : Return True
+            Case TortenixCoreEnums.CheckVisibilityEnum.NOTSET
+               If ViewMode = TortenixCoreEnums.ViewModeEnum.Browse Then
                   If Me.Moderator.HasValue = False Then
                      Return False
                   Else
@@ -161,10 +161,10 @@ Partial Public Class VisionAssignment_Select_VisionAssignmentByTeacherViewModel
    Public ReadOnly Property ModeratorFirstName_Visible As Boolean
       Get
          Select Case Me.UserCodeCheckVisibility("ModeratorFirstName")
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.FALSE : Return False
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.TRUE : Return True
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NOTSET
-               If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+            Case TortenixCoreEnums.CheckVisibilityEnum.FALSE : Return False
+            Case TortenixCoreEnums.CheckVisibilityEnum.TRUE : Return True
+            Case TortenixCoreEnums.CheckVisibilityEnum.NOTSET
+               If ViewMode = TortenixCoreEnums.ViewModeEnum.Browse Then
                   If Me.ModeratorFirstName = "" Then
                      Return False
                   Else
@@ -235,10 +235,10 @@ Partial Public Class VisionAssignment_Select_VisionAssignmentByTeacherViewModel
    Public ReadOnly Property ModeratorLastName_Visible As Boolean
       Get
          Select Case Me.UserCodeCheckVisibility("ModeratorLastName")
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.FALSE : Return False
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.TRUE : Return True
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NOTSET
-               If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+            Case TortenixCoreEnums.CheckVisibilityEnum.FALSE : Return False
+            Case TortenixCoreEnums.CheckVisibilityEnum.TRUE : Return True
+            Case TortenixCoreEnums.CheckVisibilityEnum.NOTSET
+               If ViewMode = TortenixCoreEnums.ViewModeEnum.Browse Then
                   If Me.ModeratorLastName = "" Then
                      Return False
                   Else
@@ -341,10 +341,10 @@ Partial Public Class VisionAssignment_Select_VisionAssignmentByTeacherViewModel
    Public ReadOnly Property ModeratorRequested_Visible As Boolean
       Get
          Select Case Me.UserCodeCheckVisibility("ModeratorRequested")
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.FALSE : Return False
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.TRUE : Return True
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NOTSET
-               If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+            Case TortenixCoreEnums.CheckVisibilityEnum.FALSE : Return False
+            Case TortenixCoreEnums.CheckVisibilityEnum.TRUE : Return True
+            Case TortenixCoreEnums.CheckVisibilityEnum.NOTSET
+               If ViewMode = TortenixCoreEnums.ViewModeEnum.Browse Then
                   If Me.ModeratorRequested.HasValue = False Then
                      Return False
                   Else
@@ -413,11 +413,11 @@ Partial Public Class VisionAssignment_Select_VisionAssignmentByTeacherViewModel
    Public ReadOnly Property ModeratorResponse_Visible As Boolean
       Get
          Select Case Me.UserCodeCheckVisibility("ModeratorResponse")
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.FALSE : Return False
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.TRUE : Return True
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NOTSET
+            Case TortenixCoreEnums.CheckVisibilityEnum.FALSE : Return False
+            Case TortenixCoreEnums.CheckVisibilityEnum.TRUE : Return True
+            Case TortenixCoreEnums.CheckVisibilityEnum.NOTSET
                Select Case Me.ViewMode
-                  Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse
+                  Case TortenixCoreEnums.ViewModeEnum.Browse
                      Return True
                   Case Else
                      Return True
@@ -517,10 +517,10 @@ Partial Public Class VisionAssignment_Select_VisionAssignmentByTeacherViewModel
    Public ReadOnly Property ModeratorResponseDate_Visible As Boolean
       Get
          Select Case Me.UserCodeCheckVisibility("ModeratorResponseDate")
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.FALSE : Return False
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.TRUE : Return True
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NOTSET
-               If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+            Case TortenixCoreEnums.CheckVisibilityEnum.FALSE : Return False
+            Case TortenixCoreEnums.CheckVisibilityEnum.TRUE : Return True
+            Case TortenixCoreEnums.CheckVisibilityEnum.NOTSET
+               If ViewMode = TortenixCoreEnums.ViewModeEnum.Browse Then
                   If Me.ModeratorResponseDate.HasValue = False Then
                      Return False
                   Else
@@ -589,10 +589,10 @@ Partial Public Class VisionAssignment_Select_VisionAssignmentByTeacherViewModel
    Public ReadOnly Property ModeratorResponseNote_Visible As Boolean
       Get
          Select Case Me.UserCodeCheckVisibility("ModeratorResponseNote")
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.FALSE : Return False
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.TRUE : Return True
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NOTSET
-               If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+            Case TortenixCoreEnums.CheckVisibilityEnum.FALSE : Return False
+            Case TortenixCoreEnums.CheckVisibilityEnum.TRUE : Return True
+            Case TortenixCoreEnums.CheckVisibilityEnum.NOTSET
+               If ViewMode = TortenixCoreEnums.ViewModeEnum.Browse Then
                   If Me.ModeratorResponseNote = "" Then
                      Return False
                   Else
@@ -684,10 +684,10 @@ Partial Public Class VisionAssignment_Select_VisionAssignmentByTeacherViewModel
    Public ReadOnly Property Partner_Visible As Boolean
       Get
          Select Case Me.UserCodeCheckVisibility("Partner")
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.FALSE : Return False
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.TRUE : Return True
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NOTSET
-               If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+            Case TortenixCoreEnums.CheckVisibilityEnum.FALSE : Return False
+            Case TortenixCoreEnums.CheckVisibilityEnum.TRUE : Return True
+            Case TortenixCoreEnums.CheckVisibilityEnum.NOTSET
+               If ViewMode = TortenixCoreEnums.ViewModeEnum.Browse Then
                   If Me.Partner.HasValue = False Then
                      Return False
                   Else
@@ -756,10 +756,10 @@ Partial Public Class VisionAssignment_Select_VisionAssignmentByTeacherViewModel
    Public ReadOnly Property PartnerFirstName_Visible As Boolean
       Get
          Select Case Me.UserCodeCheckVisibility("PartnerFirstName")
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.FALSE : Return False
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.TRUE : Return True
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NOTSET
-               If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+            Case TortenixCoreEnums.CheckVisibilityEnum.FALSE : Return False
+            Case TortenixCoreEnums.CheckVisibilityEnum.TRUE : Return True
+            Case TortenixCoreEnums.CheckVisibilityEnum.NOTSET
+               If ViewMode = TortenixCoreEnums.ViewModeEnum.Browse Then
                   If Me.PartnerFirstName = "" Then
                      Return False
                   Else
@@ -829,10 +829,10 @@ Partial Public Class VisionAssignment_Select_VisionAssignmentByTeacherViewModel
    Public ReadOnly Property PartnerLastname_Visible As Boolean
       Get
          Select Case Me.UserCodeCheckVisibility("PartnerLastname")
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.FALSE : Return False
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.TRUE : Return True
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NOTSET
-               If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+            Case TortenixCoreEnums.CheckVisibilityEnum.FALSE : Return False
+            Case TortenixCoreEnums.CheckVisibilityEnum.TRUE : Return True
+            Case TortenixCoreEnums.CheckVisibilityEnum.NOTSET
+               If ViewMode = TortenixCoreEnums.ViewModeEnum.Browse Then
                   If Me.PartnerLastname = "" Then
                      Return False
                   Else
@@ -935,10 +935,10 @@ Partial Public Class VisionAssignment_Select_VisionAssignmentByTeacherViewModel
    Public ReadOnly Property PartnerRequested_Visible As Boolean
       Get
          Select Case Me.UserCodeCheckVisibility("PartnerRequested")
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.FALSE : Return False
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.TRUE : Return True
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NOTSET
-               If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+            Case TortenixCoreEnums.CheckVisibilityEnum.FALSE : Return False
+            Case TortenixCoreEnums.CheckVisibilityEnum.TRUE : Return True
+            Case TortenixCoreEnums.CheckVisibilityEnum.NOTSET
+               If ViewMode = TortenixCoreEnums.ViewModeEnum.Browse Then
                   If Me.PartnerRequested.HasValue = False Then
                      Return False
                   Else
@@ -1027,11 +1027,11 @@ Partial Public Class VisionAssignment_Select_VisionAssignmentByTeacherViewModel
    Public ReadOnly Property PartnerResponse_Visible As Boolean
       Get
          Select Case Me.UserCodeCheckVisibility("PartnerResponse")
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.FALSE : Return False
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.TRUE : Return True
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NOTSET
+            Case TortenixCoreEnums.CheckVisibilityEnum.FALSE : Return False
+            Case TortenixCoreEnums.CheckVisibilityEnum.TRUE : Return True
+            Case TortenixCoreEnums.CheckVisibilityEnum.NOTSET
                Select Case Me.ViewMode
-                  Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse
+                  Case TortenixCoreEnums.ViewModeEnum.Browse
                      Return True
                   Case Else
                      Return True
@@ -1130,10 +1130,10 @@ Partial Public Class VisionAssignment_Select_VisionAssignmentByTeacherViewModel
    Public ReadOnly Property PartnerResponseDate_Visible As Boolean
       Get
          Select Case Me.UserCodeCheckVisibility("PartnerResponseDate")
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.FALSE : Return False
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.TRUE : Return True
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NOTSET
-               If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+            Case TortenixCoreEnums.CheckVisibilityEnum.FALSE : Return False
+            Case TortenixCoreEnums.CheckVisibilityEnum.TRUE : Return True
+            Case TortenixCoreEnums.CheckVisibilityEnum.NOTSET
+               If ViewMode = TortenixCoreEnums.ViewModeEnum.Browse Then
                   If Me.PartnerResponseDate.HasValue = False Then
                      Return False
                   Else
@@ -1202,10 +1202,10 @@ Partial Public Class VisionAssignment_Select_VisionAssignmentByTeacherViewModel
    Public ReadOnly Property PartnerResponseNote_Visible As Boolean
       Get
          Select Case Me.UserCodeCheckVisibility("PartnerResponseNote")
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.FALSE : Return False
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.TRUE : Return True
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NOTSET
-               If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+            Case TortenixCoreEnums.CheckVisibilityEnum.FALSE : Return False
+            Case TortenixCoreEnums.CheckVisibilityEnum.TRUE : Return True
+            Case TortenixCoreEnums.CheckVisibilityEnum.NOTSET
+               If ViewMode = TortenixCoreEnums.ViewModeEnum.Browse Then
                   If Me.PartnerResponseNote = "" Then
                      Return False
                   Else
@@ -1274,10 +1274,10 @@ Partial Public Class VisionAssignment_Select_VisionAssignmentByTeacherViewModel
    Public ReadOnly Property TeacherFirstName_Visible As Boolean
       Get
          Select Case Me.UserCodeCheckVisibility("TeacherFirstName")
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.FALSE : Return False
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.TRUE : Return True
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NOTSET
-               If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+            Case TortenixCoreEnums.CheckVisibilityEnum.FALSE : Return False
+            Case TortenixCoreEnums.CheckVisibilityEnum.TRUE : Return True
+            Case TortenixCoreEnums.CheckVisibilityEnum.NOTSET
+               If ViewMode = TortenixCoreEnums.ViewModeEnum.Browse Then
                   If Me.TeacherFirstName = "" Then
                      Return False
                   Else
@@ -1346,11 +1346,11 @@ Partial Public Class VisionAssignment_Select_VisionAssignmentByTeacherViewModel
    Public ReadOnly Property TeacherID_Visible As Boolean
       Get
          Select Case Me.UserCodeCheckVisibility("TeacherID")
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.FALSE : Return False
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.TRUE : Return True
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NOTSET
+            Case TortenixCoreEnums.CheckVisibilityEnum.FALSE : Return False
+            Case TortenixCoreEnums.CheckVisibilityEnum.TRUE : Return True
+            Case TortenixCoreEnums.CheckVisibilityEnum.NOTSET
                Select Case Me.ViewMode
-                  Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse
+                  Case TortenixCoreEnums.ViewModeEnum.Browse
                      Return True
                   Case Else
                      Return True
@@ -1415,10 +1415,10 @@ Partial Public Class VisionAssignment_Select_VisionAssignmentByTeacherViewModel
    Public ReadOnly Property TeacherLastName_Visible As Boolean
       Get
          Select Case Me.UserCodeCheckVisibility("TeacherLastName")
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.FALSE : Return False
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.TRUE : Return True
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NOTSET
-               If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+            Case TortenixCoreEnums.CheckVisibilityEnum.FALSE : Return False
+            Case TortenixCoreEnums.CheckVisibilityEnum.TRUE : Return True
+            Case TortenixCoreEnums.CheckVisibilityEnum.NOTSET
+               If ViewMode = TortenixCoreEnums.ViewModeEnum.Browse Then
                   If Me.TeacherLastName = "" Then
                      Return False
                   Else
@@ -1487,11 +1487,11 @@ Partial Public Class VisionAssignment_Select_VisionAssignmentByTeacherViewModel
    Public ReadOnly Property VisionAssignment_Visible As Boolean
       Get
          Select Case Me.UserCodeCheckVisibility("VisionAssignment")
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.FALSE : Return False
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.TRUE : Return True
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NOTSET
+            Case TortenixCoreEnums.CheckVisibilityEnum.FALSE : Return False
+            Case TortenixCoreEnums.CheckVisibilityEnum.TRUE : Return True
+            Case TortenixCoreEnums.CheckVisibilityEnum.NOTSET
                Select Case Me.ViewMode
-                  Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse
+                  Case TortenixCoreEnums.ViewModeEnum.Browse
                      Return True
                   Case Else
                      Return True
@@ -1556,11 +1556,11 @@ Partial Public Class VisionAssignment_Select_VisionAssignmentByTeacherViewModel
    Public ReadOnly Property VisionPeriod_Visible As Boolean
       Get
          Select Case Me.UserCodeCheckVisibility("VisionPeriod")
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.FALSE : Return False
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.TRUE : Return True
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NOTSET
+            Case TortenixCoreEnums.CheckVisibilityEnum.FALSE : Return False
+            Case TortenixCoreEnums.CheckVisibilityEnum.TRUE : Return True
+            Case TortenixCoreEnums.CheckVisibilityEnum.NOTSET
                Select Case Me.ViewMode
-                  Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse
+                  Case TortenixCoreEnums.ViewModeEnum.Browse
                      Return True
                   Case Else
                      Return True
@@ -1625,10 +1625,10 @@ Partial Public Class VisionAssignment_Select_VisionAssignmentByTeacherViewModel
    Public ReadOnly Property VisionPeriodDsc_Visible As Boolean
       Get
          Select Case Me.UserCodeCheckVisibility("VisionPeriodDsc")
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.FALSE : Return False
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.TRUE : Return True
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NOTSET
-               If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+            Case TortenixCoreEnums.CheckVisibilityEnum.FALSE : Return False
+            Case TortenixCoreEnums.CheckVisibilityEnum.TRUE : Return True
+            Case TortenixCoreEnums.CheckVisibilityEnum.NOTSET
+               If ViewMode = TortenixCoreEnums.ViewModeEnum.Browse Then
                   If Me.VisionPeriodDsc = "" Then
                      Return False
                   Else
@@ -1697,11 +1697,11 @@ Partial Public Class VisionAssignment_Select_VisionAssignmentByTeacherViewModel
    Public ReadOnly Property VisionWorkflow_Visible As Boolean
       Get
          Select Case Me.UserCodeCheckVisibility("VisionWorkflow")
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.FALSE : Return False
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.TRUE : Return True
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NOTSET
+            Case TortenixCoreEnums.CheckVisibilityEnum.FALSE : Return False
+            Case TortenixCoreEnums.CheckVisibilityEnum.TRUE : Return True
+            Case TortenixCoreEnums.CheckVisibilityEnum.NOTSET
                Select Case Me.ViewMode
-                  Case Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse
+                  Case TortenixCoreEnums.ViewModeEnum.Browse
                      Return True
                   Case Else
                      Return True
@@ -1766,10 +1766,10 @@ Partial Public Class VisionAssignment_Select_VisionAssignmentByTeacherViewModel
    Public ReadOnly Property VisionWorkflowDsc_Visible As Boolean
       Get
          Select Case Me.UserCodeCheckVisibility("VisionWorkflowDsc")
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.FALSE : Return False
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.TRUE : Return True
-            Case Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.NOTSET
-               If ViewMode = Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Browse Then
+            Case TortenixCoreEnums.CheckVisibilityEnum.FALSE : Return False
+            Case TortenixCoreEnums.CheckVisibilityEnum.TRUE : Return True
+            Case TortenixCoreEnums.CheckVisibilityEnum.NOTSET
+               If ViewMode = TortenixCoreEnums.ViewModeEnum.Browse Then
                   If Me.VisionWorkflowDsc = "" Then
                      Return False
                   Else
@@ -1795,13 +1795,13 @@ Partial Public Class VisionAssignment_Select_VisionAssignmentByTeacherViewModel
    End Property
 #End Region
 #Region "Parent Shared ViewModel"
-   Public ReadOnly Property ParentUpdateableViewModel As Core.ViewModels.IUpdateableViewModel
+   Public ReadOnly Property ParentUpdateableViewModel As IUpdateableViewModel
       Get
          Return ParentCollection?.ParentUpdateableViewModel
       End Get
    End Property
 
-   Public ReadOnly Property ParentContainerViewModel As Core.ViewModels.IContainerViewModel
+   Public ReadOnly Property ParentContainerViewModel As IContainerViewModel
       Get
          Return ParentCollection?.ParentContainerViewModel
       End Get

@@ -14,7 +14,7 @@ Public Class VisionAssignment_Select_VisionAssignmentByTeacherViewModelCollectio
 
   End Sub
 
-  Public Sub New(ByVal ParentContainerViewModel As Core.ViewModels.IContainerViewModel)
+  Public Sub New(ByVal ParentContainerViewModel As IContainerViewModel)
 
     ' This constructor will also assign this view as the parent updateable, so that data loads will relay through this view
 
@@ -30,9 +30,9 @@ Public Class VisionAssignment_Select_VisionAssignmentByTeacherViewModelCollectio
 
   End Sub
 
-  Public Sub New(ByVal ParentUpdateableViewModel As Core.ViewModels.IUpdateableViewModel,
-                 ByVal ParentContainerViewModel As Core.ViewModels.IContainerViewModel,
-                 Optional ByVal ParentViewModel As Core.ViewModels.IUpdateableViewModel = Nothing)
+  Public Sub New(ByVal ParentUpdateableViewModel As IUpdateableViewModel,
+                 ByVal ParentContainerViewModel As IContainerViewModel,
+                 Optional ByVal ParentViewModel As IUpdateableViewModel = Nothing)
 
     Me.ParentUpdateableViewModel = ParentUpdateableViewModel
     ' When no separate parent is given, the updateable parent also serves as ParentViewModel.

@@ -35,7 +35,7 @@ Partial Public Class VisionObservationQuestionViewModel
                 Dim OldValue = ItemModel.Answer1
                 ' PropertyChanged fires only when ChangePropertyValue reports a change.
                 ' PropertyModified below runs either way.
-                If ChangePropertyValue(OfProperty:=ItemModel.Answer1, newValue:=Value, propertyName:="Answer1") Then RaisePropertyChanged("Answer1")
+                If ChangePropertyValue(ItemModel.Answer1, Value, propertyName:="Answer1") Then RaisePropertyChanged("Answer1")
                 PropertyModified(Of String)("Answer1", OldValue, True)
             End If
         End Set
@@ -112,7 +112,7 @@ Partial Public Class VisionObservationQuestionViewModel
                 Dim OldValue = ItemModel.Answer1Points
                 ' Byte limits points to 0–255. A caller converting a larger number raises
                 ' OverflowException before the setter runs.
-                If ChangePropertyValue(OfProperty:=ItemModel.Answer1Points, newValue:=Value, propertyName:="Answer1Points") Then RaisePropertyChanged("Answer1Points")
+                If ChangePropertyValue(ItemModel.Answer1Points, Value, propertyName:="Answer1Points") Then RaisePropertyChanged("Answer1Points")
                 PropertyModified(Of Byte)("Answer1Points", OldValue, True)
             End If
         End Set
@@ -175,7 +175,7 @@ Partial Public Class VisionObservationQuestionViewModel
             ' lookup row is never written from here.
             If Value IsNot Nothing AndAlso ItemModel IsNot Nothing Then
                 Dim OldValue = ItemModel.Answer2
-                If ChangePropertyValue(OfProperty:=ItemModel.Answer2, newValue:=Value, propertyName:="Answer2") Then RaisePropertyChanged("Answer2")
+                If ChangePropertyValue(ItemModel.Answer2, Value, propertyName:="Answer2") Then RaisePropertyChanged("Answer2")
                 PropertyModified(Of String)("Answer2", OldValue, True)
             End If
         End Set
@@ -241,7 +241,7 @@ Partial Public Class VisionObservationQuestionViewModel
             ' 0–255 by its type.
             If ItemModel IsNot Nothing Then
                 Dim OldValue = ItemModel.Answer2Points
-                If ChangePropertyValue(OfProperty:=ItemModel.Answer2Points, newValue:=Value, propertyName:="Answer2Points") Then RaisePropertyChanged("Answer2Points")
+                If ChangePropertyValue(ItemModel.Answer2Points, Value, propertyName:="Answer2Points") Then RaisePropertyChanged("Answer2Points")
                 PropertyModified(Of Byte)("Answer2Points", OldValue, True)
             End If
         End Set
@@ -301,7 +301,7 @@ Partial Public Class VisionObservationQuestionViewModel
             ' Nothing is ignored, so clearing an answer needs "" rather than Nothing.
             If Value IsNot Nothing AndAlso ItemModel IsNot Nothing Then
                 Dim OldValue = ItemModel.Answer3
-                If ChangePropertyValue(OfProperty:=ItemModel.Answer3, newValue:=Value, propertyName:="Answer3") Then RaisePropertyChanged("Answer3")
+                If ChangePropertyValue(ItemModel.Answer3, Value, propertyName:="Answer3") Then RaisePropertyChanged("Answer3")
                 PropertyModified(Of String)("Answer3", OldValue, True)
             End If
         End Set
@@ -364,7 +364,7 @@ Partial Public Class VisionObservationQuestionViewModel
             ' still stored.
             If ItemModel IsNot Nothing Then
                 Dim OldValue = ItemModel.Answer3Points
-                If ChangePropertyValue(OfProperty:=ItemModel.Answer3Points, newValue:=Value, propertyName:="Answer3Points") Then RaisePropertyChanged("Answer3Points")
+                If ChangePropertyValue(ItemModel.Answer3Points, Value, propertyName:="Answer3Points") Then RaisePropertyChanged("Answer3Points")
                 PropertyModified(Of Byte)("Answer3Points", OldValue, True)
             End If
         End Set
@@ -423,7 +423,7 @@ Partial Public Class VisionObservationQuestionViewModel
             ' Same guard as Answer1: only non-null text reaches ItemModel.
             If Value IsNot Nothing AndAlso ItemModel IsNot Nothing Then
                 Dim OldValue = ItemModel.Answer4
-                If ChangePropertyValue(OfProperty:=ItemModel.Answer4, newValue:=Value, propertyName:="Answer4") Then RaisePropertyChanged("Answer4")
+                If ChangePropertyValue(ItemModel.Answer4, Value, propertyName:="Answer4") Then RaisePropertyChanged("Answer4")
                 PropertyModified(Of String)("Answer4", OldValue, True)
             End If
         End Set
@@ -486,7 +486,7 @@ Partial Public Class VisionObservationQuestionViewModel
             ' PropertyModified always.
             If ItemModel IsNot Nothing Then
                 Dim OldValue = ItemModel.Answer4Points
-                If ChangePropertyValue(OfProperty:=ItemModel.Answer4Points, newValue:=Value, propertyName:="Answer4Points") Then RaisePropertyChanged("Answer4Points")
+                If ChangePropertyValue(ItemModel.Answer4Points, Value, propertyName:="Answer4Points") Then RaisePropertyChanged("Answer4Points")
                 PropertyModified(Of Byte)("Answer4Points", OldValue, True)
             End If
         End Set
@@ -546,7 +546,7 @@ Partial Public Class VisionObservationQuestionViewModel
             ' data layer.
             If Value IsNot Nothing AndAlso ItemModel IsNot Nothing Then
                 Dim OldValue = ItemModel.Answer5
-                If ChangePropertyValue(OfProperty:=ItemModel.Answer5, newValue:=Value, propertyName:="Answer5") Then RaisePropertyChanged("Answer5")
+                If ChangePropertyValue(ItemModel.Answer5, Value, propertyName:="Answer5") Then RaisePropertyChanged("Answer5")
                 PropertyModified(Of String)("Answer5", OldValue, True)
             End If
         End Set
@@ -609,7 +609,7 @@ Partial Public Class VisionObservationQuestionViewModel
             ' setters.
             If ItemModel IsNot Nothing Then
                 Dim OldValue = ItemModel.Answer5Points
-                If ChangePropertyValue(OfProperty:=ItemModel.Answer5Points, newValue:=Value, propertyName:="Answer5Points") Then RaisePropertyChanged("Answer5Points")
+                If ChangePropertyValue(ItemModel.Answer5Points, Value, propertyName:="Answer5Points") Then RaisePropertyChanged("Answer5Points")
                 PropertyModified(Of Byte)("Answer5Points", OldValue, True)
             End If
         End Set
@@ -668,7 +668,7 @@ Partial Public Class VisionObservationQuestionViewModel
             ' Same null guard and ItemModel-only write as the other answers.
             If Value IsNot Nothing AndAlso ItemModel IsNot Nothing Then
                 Dim OldValue = ItemModel.Answer6
-                If ChangePropertyValue(OfProperty:=ItemModel.Answer6, newValue:=Value, propertyName:="Answer6") Then RaisePropertyChanged("Answer6")
+                If ChangePropertyValue(ItemModel.Answer6, Value, propertyName:="Answer6") Then RaisePropertyChanged("Answer6")
                 PropertyModified(Of String)("Answer6", OldValue, True)
             End If
         End Set
@@ -730,7 +730,7 @@ Partial Public Class VisionObservationQuestionViewModel
             ' A Byte assignment with no ItemModel is discarded.
             If ItemModel IsNot Nothing Then
                 Dim OldValue = ItemModel.Answer6Points
-                If ChangePropertyValue(OfProperty:=ItemModel.Answer6Points, newValue:=Value, propertyName:="Answer6Points") Then RaisePropertyChanged("Answer6Points")
+                If ChangePropertyValue(ItemModel.Answer6Points, Value, propertyName:="Answer6Points") Then RaisePropertyChanged("Answer6Points")
                 PropertyModified(Of Byte)("Answer6Points", OldValue, True)
             End If
         End Set
@@ -789,7 +789,7 @@ Partial Public Class VisionObservationQuestionViewModel
             ' Same null guard as the other answers.
             If Value IsNot Nothing AndAlso ItemModel IsNot Nothing Then
                 Dim OldValue = ItemModel.Answer7
-                If ChangePropertyValue(OfProperty:=ItemModel.Answer7, newValue:=Value, propertyName:="Answer7") Then RaisePropertyChanged("Answer7")
+                If ChangePropertyValue(ItemModel.Answer7, Value, propertyName:="Answer7") Then RaisePropertyChanged("Answer7")
                 PropertyModified(Of String)("Answer7", OldValue, True)
             End If
         End Set
@@ -851,7 +851,7 @@ Partial Public Class VisionObservationQuestionViewModel
             ' Same rules as Answer1Points.
             If ItemModel IsNot Nothing Then
                 Dim OldValue = ItemModel.Answer7Points
-                If ChangePropertyValue(OfProperty:=ItemModel.Answer7Points, newValue:=Value, propertyName:="Answer7Points") Then RaisePropertyChanged("Answer7Points")
+                If ChangePropertyValue(ItemModel.Answer7Points, Value, propertyName:="Answer7Points") Then RaisePropertyChanged("Answer7Points")
                 PropertyModified(Of Byte)("Answer7Points", OldValue, True)
             End If
         End Set
@@ -911,7 +911,7 @@ Partial Public Class VisionObservationQuestionViewModel
             ' copy in UpdateLKDataAsync lists exactly these eight.
             If Value IsNot Nothing AndAlso ItemModel IsNot Nothing Then
                 Dim OldValue = ItemModel.Answer8
-                If ChangePropertyValue(OfProperty:=ItemModel.Answer8, newValue:=Value, propertyName:="Answer8") Then RaisePropertyChanged("Answer8")
+                If ChangePropertyValue(ItemModel.Answer8, Value, propertyName:="Answer8") Then RaisePropertyChanged("Answer8")
                 PropertyModified(Of String)("Answer8", OldValue, True)
             End If
         End Set
@@ -973,7 +973,7 @@ Partial Public Class VisionObservationQuestionViewModel
             ' The last points slot, copied with the others in UpdateLKDataAsync.
             If ItemModel IsNot Nothing Then
                 Dim OldValue = ItemModel.Answer8Points
-                If ChangePropertyValue(OfProperty:=ItemModel.Answer8Points, newValue:=Value, propertyName:="Answer8Points") Then RaisePropertyChanged("Answer8Points")
+                If ChangePropertyValue(ItemModel.Answer8Points, Value, propertyName:="Answer8Points") Then RaisePropertyChanged("Answer8Points")
                 PropertyModified(Of Byte)("Answer8Points", OldValue, True)
             End If
         End Set
@@ -1033,7 +1033,7 @@ Partial Public Class VisionObservationQuestionViewModel
             ' enforced by this setter.
             If Value IsNot Nothing AndAlso ItemModel IsNot Nothing Then
                 Dim OldValue = ItemModel.QuestionExplanation
-                If ChangePropertyValue(OfProperty:=ItemModel.QuestionExplanation, newValue:=Value, propertyName:="QuestionExplanation") Then RaisePropertyChanged("QuestionExplanation")
+                If ChangePropertyValue(ItemModel.QuestionExplanation, Value, propertyName:="QuestionExplanation") Then RaisePropertyChanged("QuestionExplanation")
                 PropertyModified(Of String)("QuestionExplanation", OldValue, True)
             End If
         End Set
@@ -1098,7 +1098,7 @@ Partial Public Class VisionObservationQuestionViewModel
                 ' A category change also notifies
                 ' VisionObservationCategory_VisionObservationCategoryLK. This setter does not
                 ' assign that property's field, so bindings re-read whatever it already holds.
-                If ChangePropertyValue(OfProperty:=ItemModel.VisionObservationCategory, newValue:=Value, propertyName:="VisionObservationCategory") Then RaisePropertyChanged("VisionObservationCategory") : RaisePropertyChanged("VisionObservationCategory_VisionObservationCategoryLK")
+                If ChangePropertyValue(ItemModel.VisionObservationCategory, Value, propertyName:="VisionObservationCategory") Then RaisePropertyChanged("VisionObservationCategory") : RaisePropertyChanged("VisionObservationCategory_VisionObservationCategoryLK")
                 PropertyModified(Of Guid)("VisionObservationCategory", OldValue, True)
             End If
         End Set
@@ -1159,7 +1159,7 @@ Partial Public Class VisionObservationQuestionViewModel
             ' SetRecordID also lands here. With no ItemModel the key is dropped without any error.
             If ItemModel IsNot Nothing Then
                 Dim OldValue = ItemModel.VisionObservationQuestion
-                If ChangePropertyValue(OfProperty:=ItemModel.VisionObservationQuestion, newValue:=Value, propertyName:="VisionObservationQuestion") Then RaisePropertyChanged("VisionObservationQuestion")
+                If ChangePropertyValue(ItemModel.VisionObservationQuestion, Value, propertyName:="VisionObservationQuestion") Then RaisePropertyChanged("VisionObservationQuestion")
                 PropertyModified(Of Guid)("VisionObservationQuestion", OldValue, True)
             End If
         End Set
@@ -1219,7 +1219,7 @@ Partial Public Class VisionObservationQuestionViewModel
             ' user-code or lookup name applies.
             If Value IsNot Nothing AndAlso ItemModel IsNot Nothing Then
                 Dim OldValue = ItemModel.VisionObservationQuestionDsc
-                If ChangePropertyValue(OfProperty:=ItemModel.VisionObservationQuestionDsc, newValue:=Value, propertyName:="VisionObservationQuestionDsc") Then RaisePropertyChanged("VisionObservationQuestionDsc")
+                If ChangePropertyValue(ItemModel.VisionObservationQuestionDsc, Value, propertyName:="VisionObservationQuestionDsc") Then RaisePropertyChanged("VisionObservationQuestionDsc")
                 PropertyModified(Of String)("VisionObservationQuestionDsc", OldValue, True)
             End If
         End Set
@@ -1285,7 +1285,7 @@ Partial Public Class VisionObservationQuestionViewModel
                 Dim OldValue = ItemModel.VisionObservationQuestionNo
                 ' The question number is limited to 0–255 by Byte, and a missing model or lookup
                 ' reads as 0.
-                If ChangePropertyValue(OfProperty:=ItemModel.VisionObservationQuestionNo, newValue:=Value, propertyName:="VisionObservationQuestionNo") Then RaisePropertyChanged("VisionObservationQuestionNo")
+                If ChangePropertyValue(ItemModel.VisionObservationQuestionNo, Value, propertyName:="VisionObservationQuestionNo") Then RaisePropertyChanged("VisionObservationQuestionNo")
                 PropertyModified(Of Byte)("VisionObservationQuestionNo", OldValue, True)
             End If
         End Set

@@ -5,7 +5,7 @@ Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 Imports System.IO
 
-Public Class XperiosViewModel
+Partial Public Class XperiosViewModel
 
     Public Shared Property WEBView2Installed As Boolean
 
@@ -186,7 +186,7 @@ Public Class XperiosViewModel
         If ex.InnerException IsNot Nothing Then AddInnerError(ErrorContext, ex.InnerException, MethodName)
         ' The caller does not wait for the log write. Failures are handled inside LogErrorAsync,
         ' so none escape this task.
-        Task.Run(Async Function() Await LogErrorAsync(ErrorContext))
+        Task.Run(Function() LogErrorAsync(ErrorContext))
     End Sub
 
     Private Shared Sub AddInnerError(ErrorContext As Core.ErrorContext, ex As Exception, MethodName As String)

@@ -1705,8 +1705,8 @@ Public Class ZendevioContactViewModel
         End Get
         Set(ByVal value As Byte())
             If ChangePropertyValue(
-                objProperty:=m_Thumbnail,
-                NewValue:=value) Then
+                m_Thumbnail,
+                value) Then
 
                 RaisePropertyChanged("Thumbnail")
                 Modified = True
@@ -1740,8 +1740,8 @@ Public Class ZendevioContactViewModel
         End Get
         Set(ByVal value As String)
             If ChangePropertyValue(
-                objProperty:=m_NewSignInEmail,
-                NewValue:=value) Then
+                m_NewSignInEmail,
+                value) Then
 
                 RaisePropertyChanged("NewSignInEmail")
                 Modified = True
@@ -1800,7 +1800,7 @@ Public Class ZendevioContactViewModel
 
             Dim oldValue = ZendevioContactModel.LastLoggedIn
 
-            If ChangePropertyValue(objProperty:=ZendevioContactModel.LastLoggedIn, NewValue:=value, PropertyName:="LastLoggedIn") Then
+            If ChangePropertyValue(ZendevioContactModel.LastLoggedIn, value, PropertyName:="LastLoggedIn") Then
                 RaisePropertyChanged("LastLoggedIn")
                 ' The formatted text and the Details-mode visibility both depend on this date, so
                 ' they are refreshed together with it.
@@ -1886,7 +1886,7 @@ Public Class ZendevioContactViewModel
 
             Dim oldValue = ZendevioContactModel.ZendevioID
 
-            If ChangePropertyValue(objProperty:=ZendevioContactModel.ZendevioID, NewValue:=value, PropertyName:="ZendevioID") Then
+            If ChangePropertyValue(ZendevioContactModel.ZendevioID, value, PropertyName:="ZendevioID") Then
                 RaisePropertyChanged("ZendevioID")
                 ZendevioContactModel.MarkAsModified()
                 Modified = True
@@ -2056,7 +2056,7 @@ Public Class ZendevioContactViewModel
 
             Dim oldValue = ZendevioContactModel.ZendevioLanguage
 
-            If ChangePropertyValue(objProperty:=ZendevioContactModel.ZendevioLanguage, NewValue:=value, PropertyName:="ZendevioLanguage") Then
+            If ChangePropertyValue(ZendevioContactModel.ZendevioLanguage, value, PropertyName:="ZendevioLanguage") Then
                 RaisePropertyChanged("ZendevioLanguage")
                 ' The formatted list is built from this value, so it is refreshed with every
                 ' change.
@@ -2436,7 +2436,7 @@ Public Class ZendevioContactViewModel
 
             ' The role checkboxes above write through here, so every role change is recorded under
             ' "ZendevioRole" with the whole previous bit value.
-            If ChangePropertyValue(objProperty:=ZendevioContactModel.ZendevioRole, NewValue:=value, PropertyName:="ZendevioRole") Then
+            If ChangePropertyValue(ZendevioContactModel.ZendevioRole, value, PropertyName:="ZendevioRole") Then
                 RaisePropertyChanged("ZendevioRole")
                 RaisePropertyChanged("ZendevioRole_Formatted")
                 ZendevioContactModel.MarkAsModified()
@@ -2591,7 +2591,7 @@ Public Class ZendevioContactViewModel
 
             Dim oldValue = ZendevioContactModel.TermsAndConditionsAgreed
 
-            If ChangePropertyValue(objProperty:=ZendevioContactModel.TermsAndConditionsAgreed, NewValue:=value, PropertyName:="TermsAndConditionsAgreed") Then
+            If ChangePropertyValue(ZendevioContactModel.TermsAndConditionsAgreed, value, PropertyName:="TermsAndConditionsAgreed") Then
                 RaisePropertyChanged("TermsAndConditionsAgreed")
                 ' The formatted text and the Details-mode visibility depend on this date, so they
                 ' are raised together with it.

@@ -10,7 +10,7 @@ Imports Tortenix.Xperios.Core.DataEnums
 Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 
-Partial Public Class f
+Partial Public Class ActivityPlanViewModelCollection
 
     Inherits ListBaseViewModelCollection(Of ActivityPlanViewModel)
     Implements IHelpPopup

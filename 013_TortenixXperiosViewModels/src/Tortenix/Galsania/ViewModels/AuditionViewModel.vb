@@ -30,7 +30,7 @@ Partial Public Class AuditionViewModel
         Return Task.FromResult(Of ServerReplyContext)(New ServerReplyContext)
     End Function
 
-    Public Overrides Function FilterLookup(Of T)(LKName As String, LKList As List(Of T)) As List(Of T)
+    Public Overrides Function FilterLookup(Of T As ILKBaseViewModel)(LKName As String, LKList As List(Of T)) As List(Of T)
 
 
         Select Case LKName
