@@ -12,7 +12,7 @@ Partial Public Class ComboLookup
         AddValidation(cbx)
 
         Dim lst As System.ComponentModel.BindingList(Of DataObject.dtoActivityRateLookup)
-        Using oAct As Tortenix.Manager.DataProxy.ActivityRate = New Tortenix.Manager.DataProxy.ActivityRate(CoreV4.Common.ConnectionKey)
+        Using oAct As ActivityRate = New ActivityRate(CoreV4.Common.ConnectionKey)
             ' The list is taken while the proxy is still open, and the Using block disposes the
             ' proxy right after. IncludeArchive comes from the shared CoreV4 setting here, unlike
             ' the credit-based lookup, which takes it as an argument.
@@ -63,7 +63,7 @@ Partial Public Class ComboLookup
         AddValidation(cbx)
 
         Dim lst As System.ComponentModel.BindingList(Of Tortenix.DataObject.dtoActivityRateLookup)
-        Using oAct As Tortenix.Manager.DataProxy.ActivityRate = New Tortenix.Manager.DataProxy.ActivityRate(CoreV4.Common.ConnectionKey)
+        Using oAct As ActivityRate = New ActivityRate(CoreV4.Common.ConnectionKey)
             lst = New System.ComponentModel.BindingList(Of DataObject.dtoActivityRateLookup)(oAct.ActivityRateLookupCreditBased(IncludeArchive))
         End Using
 
@@ -105,7 +105,7 @@ Partial Public Class ComboLookup
 
         Dim lst As System.ComponentModel.BindingList(Of DataObject.dtoActivityTypeLookup)
 
-        Using oActG As Manager.DataProxy.ActivityGroup = New Manager.DataProxy.ActivityGroup(CoreV4.Common.ConnectionKey)
+        Using oActG As ActivityGroup = New ActivityGroup(CoreV4.Common.ConnectionKey)
             lst = New System.ComponentModel.BindingList(Of DataObject.dtoActivityTypeLookup)(oActG.ActivityTypeLookup(""))
         End Using
 
@@ -152,7 +152,7 @@ Partial Public Class ComboLookup
         AddValidation(cbx)
         Dim lst As System.ComponentModel.BindingList(Of DataObject.dtoProvisionTypeLookup)
 
-        Using oProv As Manager.DataProxy.ProvisionType = New Manager.DataProxy.ProvisionType(CoreV4.Common.ConnectionKey)
+        Using oProv As ProvisionType = New ProvisionType(CoreV4.Common.ConnectionKey)
             lst = New System.ComponentModel.BindingList(Of DataObject.dtoProvisionTypeLookup)(oProv.ProvisionTypeLookup(CoreV4.Common.IncludeArchive, IncludeAll, PeriodTypeMask))
         End Using
 
@@ -191,7 +191,7 @@ Partial Public Class ComboLookup
         AddValidation(cbx)
 
         Dim lst As System.ComponentModel.BindingList(Of DataObject.dtoProvisionPeriodLookup)
-        Using oProv As Manager.DataProxy.ProvisionType = New Manager.DataProxy.ProvisionType(CoreV4.Common.ConnectionKey)
+        Using oProv As ProvisionType = New ProvisionType(CoreV4.Common.ConnectionKey)
             lst = New System.ComponentModel.BindingList(Of DataObject.dtoProvisionPeriodLookup)(oProv.ProvisionPeriodLookup(ProvisionType, PeriodYear, OpenReportingOnly))
         End Using
 
@@ -238,7 +238,7 @@ Partial Public Class ComboLookup
         AddValidation(cbx)
 
         Dim lst As System.ComponentModel.BindingList(Of DataObject.dtoBillingPeriodYearLookup)
-        Using oTyp As Manager.DataProxy.BillingType = New Manager.DataProxy.BillingType(CoreV4.Common.ConnectionKey)
+        Using oTyp As BillingType = New BillingType(CoreV4.Common.ConnectionKey)
             lst = New System.ComponentModel.BindingList(Of DataObject.dtoBillingPeriodYearLookup)(oTyp.BillingPeriodYearLookup(BillingType))
         End Using
 
@@ -272,7 +272,7 @@ Partial Public Class ComboLookup
         AddValidation(cbx)
 
         Dim lst As System.ComponentModel.BindingList(Of DataObject.dtoPeriodYearLookup)
-        Using oTyp As Manager.DataProxy.ProvisionType = New Manager.DataProxy.ProvisionType(CoreV4.Common.ConnectionKey)
+        Using oTyp As ProvisionType = New ProvisionType(CoreV4.Common.ConnectionKey)
             lst = New System.ComponentModel.BindingList(Of DataObject.dtoPeriodYearLookup)(oTyp.PeriodYearLookup(ProvisionTypeID))
         End Using
 
@@ -316,7 +316,7 @@ Partial Public Class ComboLookup
         AddValidation(cbx)
 
         Dim lst As System.ComponentModel.BindingList(Of DataObject.dtoCoachRouteLookup)
-        Using oCRut As Manager.DataProxy.CoachRoute = New Manager.DataProxy.CoachRoute(CoreV4.Common.ConnectionKey)
+        Using oCRut As CoachRoute = New CoachRoute(CoreV4.Common.ConnectionKey)
             lst = New System.ComponentModel.BindingList(Of DataObject.dtoCoachRouteLookup)(oCRut.CoachRouteLookup(CoreV4.Common.IncludeArchive, includeNone))
         End Using
 
@@ -353,7 +353,7 @@ Partial Public Class ComboLookup
         AddValidation(cbx)
 
         Dim lst As System.ComponentModel.BindingList(Of DataObject.dtoCoachRouteStopLookup)
-        Using oCRutStp As Manager.DataProxy.CoachRoute = New Manager.DataProxy.CoachRoute(CoreV4.Common.ConnectionKey)
+        Using oCRutStp As CoachRoute = New CoachRoute(CoreV4.Common.ConnectionKey)
             lst = New System.ComponentModel.BindingList(Of DataObject.dtoCoachRouteStopLookup)(oCRutStp.CoachRouteStopLookup(CoachRouteID, includeNone))
         End Using
 
@@ -387,7 +387,7 @@ Partial Public Class ComboLookup
         AddValidation(cbx)
 
         Dim lst As System.ComponentModel.BindingList(Of DataObject.dtoEthnicGroupLookup)
-        Using oEth As Manager.DataProxy.EthnicGroup = New Manager.DataProxy.EthnicGroup(CoreV4.Common.ConnectionKey)
+        Using oEth As EthnicGroup = New EthnicGroup(CoreV4.Common.ConnectionKey)
             lst = New System.ComponentModel.BindingList(Of DataObject.dtoEthnicGroupLookup)(oEth.EthnicGroupLookup(IncludeArchive))
         End Using
 
@@ -416,7 +416,7 @@ Partial Public Class ComboLookup
         AddValidation(cbx)
 
         Dim lst As System.ComponentModel.BindingList(Of DataObject.dtoFacultyLookup)
-        Using oFac As Manager.DataProxy.Faculty = New Manager.DataProxy.Faculty(CoreV4.Common.ConnectionKey)
+        Using oFac As Faculty = New Faculty(CoreV4.Common.ConnectionKey)
             lst = New System.ComponentModel.BindingList(Of DataObject.dtoFacultyLookup)(oFac.FacultyLookup(CoreV4.Common.IncludeArchive))
         End Using
 
@@ -445,7 +445,7 @@ Partial Public Class ComboLookup
         AddValidation(cbx)
 
         Dim lst As System.ComponentModel.BindingList(Of DataObject.dtoFundingLookup)
-        Using oFun As Manager.DataProxy.Funding = New Manager.DataProxy.Funding(CoreV4.Common.ConnectionKey)
+        Using oFun As Funding = New Funding(CoreV4.Common.ConnectionKey)
             lst = New System.ComponentModel.BindingList(Of DataObject.dtoFundingLookup)(oFun.FundingLookup(CoreV4.Common.IncludeArchive))
         End Using
 

@@ -18,7 +18,7 @@ Partial Public Class ComboLookup
         Dim boUser As BindingList(Of dtoUserLookup)
         ' The data object is disposed before binding, so the returned list must not depend on it
         ' once the Using block ends.
-        Using o As New Tortenix.DataObject.User(Common.ConnectionKey)
+        Using o As New User(Common.ConnectionKey)
             boUser = New BindingList(Of dtoUserLookup)(o.UserLk(Common.IncludeArchive, BackOfficeAccess))
         End Using
 
@@ -57,7 +57,7 @@ Partial Public Class ComboLookup
 
 #Region "User Group"
     Public Shared Sub LookupUserGroup(ByVal cbx As UltraDropDownBase)
-        Using o As New Tortenix.DataObject.UserGroup(Common.ConnectionKey)
+        Using o As New UserGroup(Common.ConnectionKey)
             ' Unlike the other lookups, binding and layout run while the data object is still
             ' open.
             Dim boUserGroup As New BindingList(Of dtoUserGroupLookup)(o.UserGroupLookup(Tortenix.CoreV4.Common.IncludeArchive))

@@ -126,7 +126,7 @@ Public Class DataImportDebtors
             ' value just read from this row.
             If validHeader.Value.FieldName.Contains("AccountNo") Then
                 Dim foundDebtor As Tortenix.DataObject.Models.tblDebtor
-                Using mDebtor As New Tortenix.DataObject.Debtor(m_ConnectionKey)
+                Using mDebtor As New Debtor(m_ConnectionKey)
                     foundDebtor = mDebtor.GetDebtorByAccountNo(AccountNo)
                 End Using
                 If foundDebtor IsNot Nothing Then
@@ -176,7 +176,7 @@ Public Class DataImportDebtors
             If DtRow("PayerAccountNo") IsNot Nothing AndAlso DtRow("PayerAccountNo").ToString <> "" Then
 
                 Dim existingDebtor As DataObject.Models.tblDebtor
-                Using mDebtor As New Tortenix.DataObject.Debtor(m_ConnectionKey)
+                Using mDebtor As New Debtor(m_ConnectionKey)
                     existingDebtor = mDebtor.GetDebtorByAccountNo(DtRow("PayerAccountNo"))
                 End Using
 
@@ -210,7 +210,7 @@ Public Class DataImportDebtors
                 If Individual = True Then
 
                     Dim contacts As New List(Of dtoContactLookup)
-                    Using mcontact As New Tortenix.DataObject.Contact(m_ConnectionKey)
+                    Using mcontact As New Contact(m_ConnectionKey)
                         contacts = mcontact.ContactLookup(False, "LastName", DtRow("PayerLastName"))
                     End Using
 
@@ -250,7 +250,7 @@ Public Class DataImportDebtors
                             contactItem.Postcode = DtRow("PayerPostCode") Then
 
                             'Contact has  been found in the database
-                            Using mcontact As New Tortenix.DataObject.Contact(m_ConnectionKey)
+                            Using mcontact As New Contact(m_ConnectionKey)
 
                                 'if the contact is not a debtor, or a debtor and creditor
                                 'Nothing can be done with a contact that is only a creditor, contacts
@@ -276,7 +276,7 @@ Public Class DataImportDebtors
                 Else
 
                     Dim contacts As New List(Of dtoContactLookup)
-                    Using mcontact As New Tortenix.DataObject.Contact(m_ConnectionKey)
+                    Using mcontact As New Contact(m_ConnectionKey)
                         contacts = mcontact.ContactNonIndividualLookup(False, "ContactName", DtRow("PayerName"))
                     End Using
 
@@ -317,7 +317,7 @@ Public Class DataImportDebtors
                     Dim newJournal As New Tortenix.DataObject.Models.tblJournal
                     Dim newJournalLine As New Tortenix.DataObject.Models.tblJournalLine
                     Dim ledgerCodes As List(Of Tortenix.DataObject.dtoLedgerCodeLookup)
-                    Using mLedgerCodes As New Tortenix.DataObject.LedgerCode(m_ConnectionKey)
+                    Using mLedgerCodes As New LedgerCode(m_ConnectionKey)
                         ledgerCodes = mLedgerCodes.LedgerCodeLookup(False)
                     End Using
 
@@ -343,12 +343,12 @@ Public Class DataImportDebtors
                     newJournalLine.TransValue = CType(DtRow("PayerBalance"), Decimal)
 
                     Dim defaultDept As List(Of Tortenix.DataObject.dtoDepartmentLookup)
-                    Using mDept As New Tortenix.DataObject.Department(m_ConnectionKey)
+                    Using mDept As New Department(m_ConnectionKey)
                         defaultDept = mDept.DepartmentLookup(False)
                     End Using
                     ' Uses the first department returned. An empty lookup throws.
                     newJournalLine.Department = defaultDept(0).ID.Value
-                    Using BillingType As New DataObject.BillingType(m_ConnectionKey)
+                    Using BillingType As New BillingType(m_ConnectionKey)
                         ' The billing period comes from the first "T" billing type and today's
                         ' date, not from any value in the sheet.
                         Dim currentPeriod As List(Of DataObject.dtoBillingTypeLookup) = BillingType.BillingTypeLookup(False, "T", False)
@@ -384,7 +384,7 @@ Public Class DataImportDebtors
 
                     processProgressReporterMinor.SetProgress("Importing Debtors", SaveCount, 500)
 
-                    Using mDebtor As New Tortenix.DataObject.Debtor(m_ConnectionKey)
+                    Using mDebtor As New Debtor(m_ConnectionKey)
                         mDebtor.UpdateDebtor(updateContext, addDebtor)
                     End Using
                     importResult.RecordsImported += 1
@@ -400,7 +400,7 @@ Public Class DataImportDebtors
 
         For Each addDebtor In AddDebtors
             processProgressReporterMinor.SetProgress("Saving Debtors", recordCount, AddDebtors.Count)
-            Using mDebtor As New Tortenix.DataObject.Debtor(m_ConnectionKey)
+            Using mDebtor As New Debtor(m_ConnectionKey)
                 mDebtor.UpdateDebtor(updateContext, addDebtor)
             End Using
 

@@ -190,7 +190,7 @@ Public Class DataImportSchedule
             If header.Value.FieldName.ToLower = "schoolname" Then
                 If wRow.Cells(colCount).Value IsNot Nothing Then
                     Dim tblSchool As New Tortenix.DataObject.Models.tblSchool
-                    Using School As New Tortenix.DataObject.School(m_ConnectionKey)
+                    Using School As New School(m_ConnectionKey)
                         tblSchool = School.GetSchoolByName(wRow.Cells(colCount).Value)
                     End Using
                     If tblSchool Is Nothing Then
@@ -206,7 +206,7 @@ Public Class DataImportSchedule
                     validationResult.InvalidData.Add(String.Format("ERROR - Centre on Row {0} does not exist", wRow.Index + 1))
                 Else
                     Dim tblCentre As New Tortenix.DataObject.Models.tblCentre
-                    Using Centre As New Tortenix.DataObject.Centre(m_ConnectionKey)
+                    Using Centre As New Centre(m_ConnectionKey)
                         tblCentre = Centre.GetCentreByName(wRow.Cells(colCount).Value)
                     End Using
                     If tblCentre Is Nothing Then
@@ -221,7 +221,7 @@ Public Class DataImportSchedule
                     validationResult.InvalidData.Add(String.Format("ERROR - Group on Row {0} does not exist", wRow.Index + 1))
                 Else
                     Dim tblGroup As New Tortenix.DataObject.Models.tblGroup
-                    Using Group As New Tortenix.DataObject.Group(m_ConnectionKey)
+                    Using Group As New Group(m_ConnectionKey)
                         tblGroup = Group.GetGroupByName(wRow.Cells(colCount).Value)
                     End Using
                     If tblGroup Is Nothing Then
@@ -231,7 +231,7 @@ Public Class DataImportSchedule
             End If
             If header.Value.FieldName.ToLower = "charge" Then
                 Dim Rate As tblActivityRate
-                Using ActivityRate As New Tortenix.DataObject.ActivityRate(m_ConnectionKey)
+                Using ActivityRate As New ActivityRate(m_ConnectionKey)
                     ' Charges are matched with basis "T", the basis that teacher-time imports
                     ' use when they read the Charge column.
                     Rate = ActivityRate.GetActivityRateByDescription(wRow.Cells(colCount).Value.ToString, "T")
@@ -276,7 +276,7 @@ Public Class DataImportSchedule
         Else
             If hasTitle AndAlso hasFirstName AndAlso hasLastName Then
                 Dim tblTeacher As New Tortenix.DataObject.Models.tblTeacher
-                Using Teacher As New Tortenix.DataObject.Teacher(m_ConnectionKey)
+                Using Teacher As New Teacher(m_ConnectionKey)
                     tblTeacher = Teacher.GetTeacherByName(teacherTitle, teacherFirstname, teacherLastName)
 
                 End Using
@@ -300,13 +300,13 @@ Public Class DataImportSchedule
         Dim tblActivityPlans As List(Of tblActivityPlan) = New List(Of tblActivityPlan)
         Dim rowCount As Integer = 0
         Dim LedgerCodeDsc As List(Of dtoLedgerCodeLookup)
-        Using LedgerCode As New Tortenix.DataObject.LedgerCode(m_ConnectionKey)
+        Using LedgerCode As New LedgerCode(m_ConnectionKey)
             LedgerCodeDsc = LedgerCode.LedgerCodeLookup(False)
         End Using
         ' The discipline is looked up once, before the loop, so every activity created by this
         ' import gets the first discipline in the lookup.
         Dim disciplineID As System.Guid = New Guid
-        Using ReportDiscipline As New Tortenix.DataObject.ReportDiscipline(m_ConnectionKey)
+        Using ReportDiscipline As New ReportDiscipline(m_ConnectionKey)
             disciplineID = ReportDiscipline.DisciplineLookup(False)(0).ID
         End Using
 
@@ -399,7 +399,7 @@ Public Class DataImportSchedule
             ' rate.
             Dim getNewCharge As Boolean = True
             If m_ImportType = DataImportCommon.ImportType.SchoolBilledSchedulesByTeacherTime Then
-                Using ActivityRate As New Tortenix.DataObject.ActivityRate(m_ConnectionKey)
+                Using ActivityRate As New ActivityRate(m_ConnectionKey)
                     For Each lstRate In ActivityRate.ActivityRateLookup(False, False)
                         If lstRate.ActivityRateDsc = row("Charge") Then
                             tblActivityRate = ActivityRate.GetActivityRate(lstRate.ID)
@@ -410,7 +410,7 @@ Public Class DataImportSchedule
                 End Using
             End If
             If getNewCharge = True Then
-                Using ActivityRate As New Tortenix.DataObject.ActivityRate(m_ConnectionKey)
+                Using ActivityRate As New ActivityRate(m_ConnectionKey)
                     ' The rate basis matches the charge basis set further down: "P" for
                     ' per-pupil, payer-billed and centre imports, and "T" for teacher-time
                     ' imports. Allowance and group imports fetch no rate here.
@@ -437,7 +437,7 @@ Public Class DataImportSchedule
                     If tblActivityRate.LedgerCodeID = Guid.Empty Then
                         tblActivityRate.LedgerCodeID = LedgerCodeDsc(0).ID
                     End If
-                    Using ActivityRate As New Tortenix.DataObject.ActivityRate(m_ConnectionKey)
+                    Using ActivityRate As New ActivityRate(m_ConnectionKey)
                         ActivityRate.UpdateActivityRate(updateContext, tblActivityRate)
                     End Using
                 End If
@@ -502,7 +502,7 @@ Public Class DataImportSchedule
             ElseIf m_ImportType <> DataImportCommon.ImportType.GroupSchedules Then
                 If row("SchoolName") IsNot Nothing AndAlso row("SchoolName").ToString <> "" Then
                     Dim tblSchool As tblSchool
-                    Using School As New Tortenix.DataObject.School(m_ConnectionKey)
+                    Using School As New School(m_ConnectionKey)
                         tblSchool = School.GetSchoolByName(row("SchoolName"))
                     End Using
 
@@ -530,7 +530,7 @@ Public Class DataImportSchedule
 
             If m_ImportType = DataImportCommon.ImportType.GroupSchedules Then
                 Dim tblGroup As New tblGroup
-                Using Group As New Tortenix.DataObject.Group(m_ConnectionKey)
+                Using Group As New Group(m_ConnectionKey)
                     tblGroup = Group.GetGroupByName(row("GroupName"))
                 End Using
                 tblActivityPlan.GroupID = tblGroup.GroupId
@@ -621,7 +621,7 @@ Public Class DataImportSchedule
                             Dim lineDetailLastname As String = row("TeacherLastName").ToString
                             Dim tblTeacherContractLineDetail As New tblTeacherContractLineDetail
                             Dim tblTeacher As New tblTeacher
-                            Using Teacher As New Tortenix.DataObject.Teacher(m_ConnectionKey)
+                            Using Teacher As New Teacher(m_ConnectionKey)
                                 tblTeacher = Teacher.GetTeacherByName(lineDetailtitle, lineDetailFirstName, lineDetailLastname)
                             End Using
                             If tblTeacher IsNot Nothing Then

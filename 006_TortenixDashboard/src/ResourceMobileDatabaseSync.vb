@@ -5,6 +5,44 @@ Partial Public Class ResourceMobileDatabaseSync
 
 
     ''' <summary>
+    ''' Builds the parameters shared by the hire commands. The key is always added, and the column
+    ''' parameters only when isDelete is False. The names match SetResourceHireLoanCommandParameters.
+    ''' </summary>
+    Private Sub AddResourceHireLoanCommandParameters(ByVal cmd As SqlCeCommand, ByVal isDelete As Boolean)
+        cmd.Parameters.Add("@HireId", SqlDbType.UniqueIdentifier, 16)
+        If isDelete = False Then
+            cmd.Parameters.Add("@DateOfAgreement", SqlDbType.DateTime, 8)
+            cmd.Parameters.Add("@DateSignedHireAgreement", SqlDbType.DateTime, 8)
+            cmd.Parameters.Add("@DateHireAgreementEnds", SqlDbType.DateTime, 8)
+            cmd.Parameters.Add("@HireType", SqlDbType.NVarChar, 1)
+            cmd.Parameters.Add("@HireNotes", SqlDbType.NVarChar, 4000)
+            cmd.Parameters.Add("@ContactId", SqlDbType.UniqueIdentifier, 16)
+            cmd.Parameters.Add("@IsHire", SqlDbType.Bit, 1)
+            cmd.Parameters.Add("@PupilFirstName", SqlDbType.NVarChar, 50)
+            cmd.Parameters.Add("@PupilLastName", SqlDbType.NVarChar, 50)
+        End If
+    End Sub 'AddResourceHireLoanCommandParameters
+
+    ''' <summary>
+    ''' Copies one hire record into a command built with isDelete = False; dates not set go in as
+    ''' nulls.
+    ''' </summary>
+    Private Sub SetResourceHireLoanCommandParameters(ByVal cmd As SqlCeCommand, ByVal dtoResourceSyncResourceHireLoan As dtoResourceSyncResourceHireLoan)
+        With dtoResourceSyncResourceHireLoan
+            cmd.Parameters("@HireId").Value = .HireId
+            cmd.Parameters("@DateOfAgreement").Value = .DateOfAgreement
+            cmd.Parameters("@DateSignedHireAgreement").Value = If(.DateSignedHireAgreement.HasValue, CObj(.DateSignedHireAgreement.Value), DBNull.Value)
+            cmd.Parameters("@DateHireAgreementEnds").Value = If(.DateHireAgreementEnds.HasValue, CObj(.DateHireAgreementEnds.Value), DBNull.Value)
+            cmd.Parameters("@HireType").Value = .HireType
+            cmd.Parameters("@HireNotes").Value = If(.HireNotes, "")
+            cmd.Parameters("@ContactId").Value = .ContactId
+            cmd.Parameters("@IsHire").Value = .IsHire
+            cmd.Parameters("@PupilFirstName").Value = If(.PupilFirstName, "")
+            cmd.Parameters("@PupilLastName").Value = If(.PupilLastName, "")
+        End With
+    End Sub 'SetResourceHireLoanCommandParameters
+
+    ''' <summary>
     ''' Writes each hire record over the local row with the same HireId. The HireId is only used to
     ''' pick the row and is not itself changed.
     ''' </summary>

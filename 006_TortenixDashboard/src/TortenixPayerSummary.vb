@@ -24,7 +24,7 @@ Public Class TortenixPayerSummary
 
         m_DebtorId = DebtorId
 
-        Using dbDebtor As Tortenix.CoreV4.Debtor = New Tortenix.CoreV4.Debtor(Tortenix.CoreV4.Common.ConnectionKey)
+        Using dbDebtor As Debtor = New Debtor(Tortenix.CoreV4.Common.ConnectionKey)
             m_dtoPayerSummary = dbDebtor.GetDebtorSummary(m_DebtorId, False)
         End Using
 
@@ -96,7 +96,7 @@ Public Class TortenixPayerSummary
 
     Private Sub GetPupilGroupSummary(ByVal PupilId As Guid)
 
-        Using dbPupilGroup As Tortenix.CoreV4.PupilGroup = New Tortenix.CoreV4.PupilGroup(Tortenix.CoreV4.Common.ConnectionKey)
+        Using dbPupilGroup As PupilGroup = New PupilGroup(Tortenix.CoreV4.Common.ConnectionKey)
             m_dtoGroupMemberLookupList = dbPupilGroup.GetPupilGroupSummary(PupilId)
         End Using
 
@@ -106,7 +106,7 @@ Public Class TortenixPayerSummary
     End Sub
 
     Private Sub GetPupilTuitionSummary(ByVal PupilId As Guid)
-        Using dbPupilTuition As Tortenix.CoreV4.PupilTuition = New Tortenix.CoreV4.PupilTuition(Tortenix.CoreV4.Common.ConnectionKey)
+        Using dbPupilTuition As PupilTuition = New PupilTuition(Tortenix.CoreV4.Common.ConnectionKey)
             m_dtoPupilTuitionLookupList = dbPupilTuition.GetPupilTuitionSummary(PupilId)
         End Using
 
@@ -118,7 +118,7 @@ Public Class TortenixPayerSummary
 
     Private Sub GetPupilResourceSummary(ByVal PupilId As Guid)
 
-        Using dbResourceHire As Tortenix.CoreV4.ResourceHireLoan = New Tortenix.CoreV4.ResourceHireLoan(Tortenix.CoreV4.Common.ConnectionKey)
+        Using dbResourceHire As ResourceHireLoan = New ResourceHireLoan(Tortenix.CoreV4.Common.ConnectionKey)
             m_dtoResourceHireLookupList = dbResourceHire.GetPupilResourceSummary(PupilId)
         End Using
 

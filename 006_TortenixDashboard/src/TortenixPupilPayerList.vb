@@ -21,7 +21,7 @@ Public Class TortenixPupilPayerList
         m_PupilID = PupilID
 
         Dim dtoDebtorList As List(Of DataObject.dtoPupilPayer)
-        Using dbPayers As New Tortenix.DataObject.Debtor(Tortenix.CoreV4.Common.ConnectionKey)
+        Using dbPayers As New Debtor(Tortenix.CoreV4.Common.ConnectionKey)
             ' The result is a full List, so binding happens after the connection is disposed.
             dtoDebtorList = dbPayers.GetDebtorList(m_PupilID)
         End Using
@@ -33,7 +33,7 @@ Public Class TortenixPupilPayerList
 
     Private Sub dgPayers_DoubleClickRow(sender As Object, e As DoubleClickRowEventArgs) Handles dgPayers.DoubleClickRow
         Dim tblDebtor As New tblContact
-        Using dbContact As New DataObject.Contact(Tortenix.CoreV4.Common.ConnectionKey)
+        Using dbContact As New Contact(Tortenix.CoreV4.Common.ConnectionKey)
             ' The Debtor and Classification columns are hidden in the grid layout but must stay
             ' bound, because this handler reads both by key.
             tblDebtor = dbContact.GetContact(e.Row.Cells("Debtor").Value)

@@ -21,7 +21,7 @@ Public Class TortenixPupilSubscription
         CoreV4.ComboLookup.LookupSubscription(cbxSubscription)
         m_PupilID = PupilID
         m_dShowPopupMenu = dShowPopupMenu
-        Using _subscription As New CoreV4.Subscription(Common.ConnectionKey)
+        Using _subscription As New Subscription(Common.ConnectionKey)
             m_tblSubscriptionMembers = _subscription.GetPupilSubscriptions(m_PupilID)
         End Using
         ' Each call adds another handler, so Display must run once per instance or a double-click

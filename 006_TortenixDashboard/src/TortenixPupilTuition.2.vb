@@ -37,7 +37,7 @@ Partial Public Class TortenixPupilTuition
 
         Try
 
-            Using oData As New Tortenix.DataObject.PupilTuition(CoreV4.Common.ConnectionKey)
+            Using oData As New PupilTuition(CoreV4.Common.ConnectionKey)
                 oData.UpdatePupilTuitionList(Me.UpdateContext, m_tblPupilTuitionList, m_tblDiaryVenueList)
             End Using
 
@@ -90,8 +90,8 @@ Partial Public Class TortenixPupilTuition
         ' again below keeps exactly one subscription per grid while the tuition list is reloaded.
         removehandlers()
 
-        Using oData = New Tortenix.DataObject.PupilTuition(Tortenix.CoreV4.Common.ConnectionKey)
-            Me.m_tblPupilTuitionList = oData.GetPupilTuitionByPupil(tblPupil.PupilID, False)
+        Using oData = New PupilTuition(Tortenix.CoreV4.Common.ConnectionKey)
+            Me.m_tblPupilTuitionList = oData.GetPupilTuitionByPupilID(tblPupil.PupilID, False)
         End Using
         ' A new, empty venue list is created on every Display, so nothing left from a previous
         ' pupil is saved with this one.

@@ -45,7 +45,7 @@ Partial Public Class TortenixPupilTuition
             Dim EndDateDsc As String = ""
 
             Dim tblActivityPlan As New DataObject.Models.tblActivityPlan
-            Using ds As New DataObject.Schedule(Tortenix.CoreV4.Common.ConnectionKey)
+            Using ds As New Schedule(Tortenix.CoreV4.Common.ConnectionKey)
                 tblActivityPlan = ds.GetActivityPlan(tblPupilProvision.ActivityPlan)
             End Using
 
@@ -89,7 +89,7 @@ Partial Public Class TortenixPupilTuition
     ''' no matching row are skipped.
     ''' </summary>
     Private Sub PupilFinishConfirmed(ByVal pupilFinishList As List(Of frmPupilFinish.PupilFinish))
-        Using ds As New DataObject.PupilTuition(Tortenix.CoreV4.Common.ConnectionKey)
+        Using ds As New PupilTuition(Tortenix.CoreV4.Common.ConnectionKey)
 
             For Each pupilFinish As frmPupilFinish.PupilFinish In pupilFinishList
 
@@ -268,7 +268,7 @@ Partial Public Class TortenixPupilTuition
 
         Dim registers As List(Of DataObject.dtoRegisterKeyLookup)
 
-        Using ds As New DataObject.RegisterKey(Tortenix.CoreV4.Common.ConnectionKey)
+        Using ds As New RegisterKey(Tortenix.CoreV4.Common.ConnectionKey)
             registers = ds.RegisterKeyLookup(True)
         End Using
 
@@ -450,6 +450,20 @@ Partial Public Class TortenixPupilTuition
             Throw
         End Try
 
+    End Sub
+
+    ''' <summary>
+    ''' Shows the provisions and billing periods of the active tuition row.
+    ''' </summary>
+    Private Sub refreshPupilTuition()
+        If Me.dgTuition.ActiveRow Is Nothing OrElse Not TypeOf Me.dgTuition.ActiveRow.ListObject Is DataObject.Models.tblPupilTuition Then Exit Sub
+        Dim tblPupilTuition As DataObject.Models.tblPupilTuition = DirectCast(Me.dgTuition.ActiveRow.ListObject, DataObject.Models.tblPupilTuition)
+        Me.bsPupilProvision.DataSource = tblPupilTuition.tblPupilTuitionDetails.SelectMany(Function(O) O.tblPupilProvisions).OrderBy(Function(O) O.FromDate).ToList
+        Me.bsPupilBillingPeriod.DataSource = tblPupilTuition.tblPupilBillingPeriods
+    End Sub
+
+    Private Sub dgPupilBillingPeriod_AfterCellUpdate(ByVal sender As Object, ByVal e As CellEventArgs)
+        Call modified()
     End Sub
 
 End Class

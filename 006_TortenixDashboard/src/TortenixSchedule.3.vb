@@ -38,7 +38,7 @@ Partial Public Class TortenixSchedule
         End If
 
         Using apTuition As New PupilTuition(Common.ConnectionKey)
-            Dim tblPupilTuitionList As List(Of tblPupilTuition) = apTuition.GetPupilTuitionByPupil(tblPupilWaitingList.PupilID, False)
+            Dim tblPupilTuitionList As List(Of tblPupilTuition) = apTuition.GetPupilTuitionByPupilID(tblPupilWaitingList.PupilID, False)
             For Each existingTuition As tblPupilTuition In tblPupilTuitionList
                 For Each existingDetail As tblPupilTuitionDetail In existingTuition.tblPupilTuitionDetails
                     Dim PupilActivtyPlan As Boolean?

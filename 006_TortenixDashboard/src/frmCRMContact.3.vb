@@ -133,7 +133,7 @@ Partial Public Class frmCRMContact
         Else
             Try
                 SyncLookupView(ID)
-                Using O As New Tortenix.Manager.DataProxy.Contact(CoreV4.Common.ConnectionKey)
+                Using O As New Contact(CoreV4.Common.ConnectionKey)
                     m_tblContact = O.GetCRMContact(ID)
                 End Using
                 Exists = True
@@ -243,7 +243,7 @@ Partial Public Class frmCRMContact
 
     Public Overrides Function ValidateData() As String
 
-        Using O As New Tortenix.Manager.DataProxy.Contact(CoreV4.Common.ConnectionKey)
+        Using O As New Contact(CoreV4.Common.ConnectionKey)
             Return O.ValidateContact(m_tblContact)
         End Using
 
@@ -288,7 +288,7 @@ Partial Public Class frmCRMContact
 
             End If
 
-            Using O As New Tortenix.Manager.DataProxy.Contact(CoreV4.Common.ConnectionKey)
+            Using O As New Contact(CoreV4.Common.ConnectionKey)
                 O.UpdateContact(UpdateContext, m_tblContact)
             End Using
 
@@ -530,7 +530,7 @@ Partial Public Class frmCRMContact
         'Getting a list of parent contacts
         Dim OL As List(Of Tortenix.DataObject.Models.tblContact) = New List(Of DataObject.Models.tblContact)
 
-        Using ProxyContact As New Tortenix.Manager.DataProxy.Contact(CoreV4.Common.ConnectionKey)
+        Using ProxyContact As New Contact(CoreV4.Common.ConnectionKey)
             OL = ProxyContact.GetContactAssociationsForChildContactRecord(CType(m_tblContact.ContactID, Guid))
         End Using
 

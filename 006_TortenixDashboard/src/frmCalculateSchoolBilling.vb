@@ -79,7 +79,7 @@ Public Class frmCalculateSchoolBilling
         End If
 
         Dim NotInvoicedItems As Integer
-        Using BillingSvc As New Tortenix.DataObject.DLInvoice(Tortenix.CoreV4.Common.ConnectionKey)
+        Using BillingSvc As New DLInvoice(Tortenix.CoreV4.Common.ConnectionKey)
             ' Only period type "U" uses the adhoc end date; every other type checks invoices up to
             ' the current time.
             Dim ToDate As Date = CDate(IIf(TortenixBillingType1.BillingPeriodType = "U", TortenixBillingType1.AdhocToDate, Now()))
@@ -112,9 +112,9 @@ Public Class frmCalculateSchoolBilling
                 m_JobCount += 1
             End If
 
-            Using BillingSvc As New Tortenix.DataObject.CalculateCharges(Tortenix.CoreV4.Common.ConnectionKey)
+            Using BillingSvc As New CalculateCharges(Tortenix.CoreV4.Common.ConnectionKey)
 
-                Using SchoolSvc As New Tortenix.DataObject.School(CoreV4.Common.ConnectionKey)
+                Using SchoolSvc As New School(CoreV4.Common.ConnectionKey)
 
                     Dim SchoolList As List(Of dtoSchoolLookup) = SchoolSvc.SchoolLookup(False)
 

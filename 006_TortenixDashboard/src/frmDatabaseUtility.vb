@@ -259,7 +259,7 @@ Partial Public Class frmDatabaseUtility
 
 
     Private Sub TestResourceSync()
-        Dim sync As New Sync.ResourceMobileDatabaseSync()
+        Dim sync As New ResourceMobileDatabaseSync()
         Dim progressMaximum As New dsetProgressMaximum(AddressOf setProgressMaximum)
         Dim progressValue As New dsetProgressValue(AddressOf setProgressValue)
         Dim progressText As New dSetProgressText(AddressOf setStatusText)

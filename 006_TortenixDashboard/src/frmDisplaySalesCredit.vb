@@ -1,7 +1,7 @@
 Imports Tortenix.CoreV4
 
 Public Class frmDisplaySalesCredit
-    Inherits Tortenix.Dashboard.frmReadOnlyBase
+    Inherits Tortenix.CoreV4.frmReadOnlyBase
     Private tblCreditReason As DataObject.Models.tblCreditReason
     
     Protected Overrides Sub SetFunctionKey()

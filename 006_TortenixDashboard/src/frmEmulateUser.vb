@@ -22,7 +22,7 @@ Public Class frmEmulateUser
 
         Dim UserList As New List(Of dtoUserLookup)
         Dim FinalUserList As List(Of dtoUserLookup)
-        Using tUser As New Tortenix.DataObject.User(Common.ConnectionKey)
+        Using tUser As New User(Common.ConnectionKey)
             UserList = tUser.UserLk(False, True)
         End Using
         ' Users without a domain login are dropped, because that login is both the display and the

@@ -158,7 +158,7 @@ Public Class frmEnterManualInvoices
                         i += 1
                     End If
                 Next
-                Using da As New Tortenix.DataObject.DLInvoice(Tortenix.CoreV4.Common.ConnectionKey)
+                Using da As New DLInvoice(Tortenix.CoreV4.Common.ConnectionKey)
                     da.UpdateDLInvoice(UpdateContext, tblDLInvoice)
                 End Using
                 Modified = False
@@ -192,7 +192,7 @@ Public Class frmEnterManualInvoices
         Dim sb As Text.StringBuilder
 
         Try
-            Using da As New Tortenix.DataObject.Debtor(Tortenix.CoreV4.Common.ConnectionKey)
+            Using da As New Debtor(Tortenix.CoreV4.Common.ConnectionKey)
                 tblDebtor = da.GetDebtorByAccountNo(txtAccountNo.Text)
             End Using
 
@@ -301,7 +301,7 @@ Public Class frmEnterManualInvoices
             .BillingPeriod = TortenixBillingType.BillingPeriod
             .OrderNo = txtOrderNo.Text
 
-            Using da As New Tortenix.DataObject.DLInvoice(Tortenix.CoreV4.Common.ConnectionKey)
+            Using da As New DLInvoice(Tortenix.CoreV4.Common.ConnectionKey)
                 ' The invoice number is fetched on every UpdateData call, not when the invoice is
                 ' created.
                 .TransNo = da.GetDLGetNextInvoiceNo(0)
@@ -434,7 +434,7 @@ Public Class frmEnterManualInvoices
         ' loop through each line
         For Each tblDLInvoiceLine As tblDLInvoiceLine In tblDLInvoice.tblDLInvoiceLines
             If Not tblDLInvoiceLine.ChangeTracker.State = Tortenix.DataObject.Models.ObjectState.Deleted Then
-                Using da As New Tortenix.DataObject.VATCode(Tortenix.CoreV4.Common.ConnectionKey)
+                Using da As New VATCode(Tortenix.CoreV4.Common.ConnectionKey)
                     ' The rate is re-read from the line's VAT code on every recalculation, so
                     ' changing a line's VAT code changes its VAT. This runs one lookup per live
                     ' line each time.
@@ -530,7 +530,7 @@ Public Class frmEnterManualInvoices
     End Sub
 
     Private Sub frmEnterManualInvoices_Load(sender As Object, e As EventArgs) Handles Me.Load
-        Using da As New Tortenix.DataObject.ParameterEducation(Tortenix.CoreV4.Common.ConnectionKey)
+        Using da As New ParameterEducation(Tortenix.CoreV4.Common.ConnectionKey)
 
             If Not da.tblParameterEducation.UseDepartment Then
                 ' When departments are not in use, the first department is preselected, so new

@@ -139,7 +139,7 @@ Public Class frmEventDelegate
     Private Sub DisplayPupilAndPayerDetails()
         Dim PupilDetails As New DataObject.Models.tblPupil
 
-        Using Pupil As New Tortenix.Manager.DataObject.Pupil(CoreV4.Common.ConnectionKey)
+        Using Pupil As New Pupil(CoreV4.Common.ConnectionKey)
             PupilDetails = Pupil.GetPupilWithContact(m_tblEventDelegate.ContactID)
         End Using
         If Not PupilDetails Is Nothing Then
@@ -160,7 +160,7 @@ Public Class frmEventDelegate
         End If
 
         Dim PayerDetails As New DataObject.Models.tblDebtor
-        Using Debtor As New Manager.DataObject.Debtor(CoreV4.Common.ConnectionKey)
+        Using Debtor As New Debtor(CoreV4.Common.ConnectionKey)
             PayerDetails = Debtor.GetDebtorWithContact(m_tblEventDelegate.Payer)
         End Using
         If Not PayerDetails Is Nothing Then

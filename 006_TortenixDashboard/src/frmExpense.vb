@@ -48,7 +48,7 @@ Public Class frmExpense
         Else
             Try
                 SyncLookupView(ID)
-                Using db As New DataObject.Expense(CoreV4.Common.ConnectionKey)
+                Using db As New Expense(CoreV4.Common.ConnectionKey)
                     tblExpense = db.GetExpense(ID)
 
                 End Using
@@ -81,7 +81,7 @@ Public Class frmExpense
     End Sub
 
     Public Overrides Function ValidateData() As String
-        Using chk As New DataObject.Expense(Tortenix.CoreV4.Common.ConnectionKey)
+        Using chk As New Expense(Tortenix.CoreV4.Common.ConnectionKey)
             Return chk.ValidateExpense(tblExpense)
         End Using
     End Function

@@ -41,7 +41,7 @@ Public Class frmFaculty
         Else
             Try
                 SyncLookupView(ID)
-                Using db As New DataObject.Faculty(CoreV4.Common.ConnectionKey)
+                Using db As New Faculty(CoreV4.Common.ConnectionKey)
                     tblFaculty = db.GetFaculty(ID)
 
                 End Using
@@ -74,7 +74,7 @@ Public Class frmFaculty
     End Sub
 
     Public Overrides Function ValidateData() As String
-        Using chk As New DataObject.Faculty(Tortenix.CoreV4.Common.ConnectionKey)
+        Using chk As New Faculty(Tortenix.CoreV4.Common.ConnectionKey)
             Return chk.ValidateFaculty(tblFaculty)
         End Using
     End Function

@@ -54,7 +54,7 @@ Public Class frmParentRelationshipType
             Try
                 SyncLookupView(ID)
 
-                Using pt As New DataObject.RelationshipType(Common.ConnectionKey)
+                Using pt As New RelationshipType(Common.ConnectionKey)
                     tblRelationshipType = pt.GetRelationshipType(ID)
                 End Using
                 Exists = True
@@ -133,7 +133,7 @@ Public Class frmParentRelationshipType
 
             'Call class method to update the RelationshipType.
 
-            Using pt As New DataObject.RelationshipType(Common.ConnectionKey)
+            Using pt As New RelationshipType(Common.ConnectionKey)
                 pt.UpdateRelationshipType(UpdateContext, tblRelationshipType)
             End Using
 
@@ -174,7 +174,7 @@ Public Class frmParentRelationshipType
 
     Public Overrides Function ValidateData() As String
 
-        Using pt As New DataObject.RelationshipType(Common.ConnectionKey)
+        Using pt As New RelationshipType(Common.ConnectionKey)
             ValidateData = pt.ValidateRelationshipType(tblRelationshipType)
         End Using
 

@@ -147,7 +147,7 @@ Public Class frmPrintBase
         If RibbonExtender.ProcessStandardmenu(e.Tool.Key) Then Exit Sub
         Select Case e.Tool.Key
             Case "AboutTortenix"
-                Dim frm As New frmAbout
+                Dim frm As New CoreV4.frmAbout
                 frm.ShowDialog()
             Case "Preview"
                 ' Hidden for the whole run so a DoEvents call inside it cannot start a second

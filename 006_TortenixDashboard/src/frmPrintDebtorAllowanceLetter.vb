@@ -13,7 +13,7 @@ Public Class frmPrintDebtorAllowanceLetter
         InitializeComponent()
 
         ' The Using block disposes the Debtor object once the lookup has filled the combo list.
-        Using pupil As New Tortenix.DataObject.Debtor(Common.ConnectionKey)
+        Using pupil As New Debtor(Common.ConnectionKey)
 
             Tortenix.DataObject.ComboLookup.LookupPupilPayer(Me.cbxDebtor, pupil.DebtorIndividualLookup(False, "", ""))
         End Using

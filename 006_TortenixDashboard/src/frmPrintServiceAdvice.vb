@@ -75,7 +75,7 @@ Public Class frmPrintServiceAdvice
     Private Sub cbxBillingType_ValueChanged(sender As Object, e As EventArgs) Handles cbxBillingType.ValueChanged
         If cbxBillingType.IsItemInList = True Then
             Dim bt As tblBillingType
-            Using oBT As New DataObject.BillingType(Common.ConnectionKey)
+            Using oBT As New BillingType(Common.ConnectionKey)
                 bt = oBT.GetBillingType(cbxBillingType.Value)
             End Using
 

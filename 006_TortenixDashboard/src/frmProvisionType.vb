@@ -101,7 +101,7 @@ Public Class frmProvisionType
 
       Try
         SyncLookupView(ID)
-        Using BO As New DataObject.ProvisionType(Common.ConnectionKey)
+        Using BO As New ProvisionType(Common.ConnectionKey)
           tblProvisionType = BO.GetProvisionType(ID)
         End Using
         Me.Exists = True
@@ -154,7 +154,7 @@ Public Class frmProvisionType
 #Region "SaveButton"
 
   Public Overrides Function ValidateData() As String
-    Using SR As New DataObject.ProvisionType(Common.ConnectionKey)
+    Using SR As New ProvisionType(Common.ConnectionKey)
       Return SR.ValidateProvisionType(tblProvisionType)
     End Using
   End Function
@@ -190,7 +190,7 @@ Public Class frmProvisionType
         Me.currentAcademicYear = Now.Year
       End If
 
-      Using BO As New DataObject.ProvisionType(Common.ConnectionKey)
+      Using BO As New ProvisionType(Common.ConnectionKey)
         ' Annual and ad hoc types get their periods generated only when first added. The
         ' empty-period check below then applies to every period type.
         If (tblProvisionType.PeriodType = "A") OrElse (tblProvisionType.PeriodType = "U") Then
@@ -229,7 +229,7 @@ Public Class frmProvisionType
         ' Detached so that the generated rows do not raise AfterCellUpdate. Modified is set once
         ' below instead.
         dgProvisionPeriods_RemoveHandlers()
-        Using BO As New DataObject.ProvisionType(Common.ConnectionKey)
+        Using BO As New ProvisionType(Common.ConnectionKey)
           BO.GetNewProvisionPeriods(cbxAcademicYear.Value, ParameterEducation.tblParameterEducation(Common.ConnectionKey).StartAcademicYearMonth, m_DefineProvisionBreaks, "1", Me.tblProvisionType)
         End Using
         Me.Modified = True
@@ -243,7 +243,7 @@ Public Class frmProvisionType
       Case "ProvisionType_Add3Terms"
         Me.dgProvisionPeriods.UpdateData()
         dgProvisionPeriods_RemoveHandlers()
-        Using BO As New DataObject.ProvisionType(Common.ConnectionKey)
+        Using BO As New ProvisionType(Common.ConnectionKey)
           BO.GetNewProvisionPeriods(cbxAcademicYear.Value, ParameterEducation.tblParameterEducation(Common.ConnectionKey).StartAcademicYearMonth, m_DefineProvisionBreaks, "3", Me.tblProvisionType)
         End Using
         Me.Modified = True
@@ -256,7 +256,7 @@ Public Class frmProvisionType
       Case "ProvisionType_Add6Terms"
         Me.dgProvisionPeriods.UpdateData()
         dgProvisionPeriods_RemoveHandlers()
-        Using BO As New DataObject.ProvisionType(Common.ConnectionKey)
+        Using BO As New ProvisionType(Common.ConnectionKey)
           BO.GetNewProvisionPeriods(cbxAcademicYear.Value, ParameterEducation.tblParameterEducation(Common.ConnectionKey).StartAcademicYearMonth, m_DefineProvisionBreaks, "6", Me.tblProvisionType)
         End Using
         Me.Modified = True
@@ -269,7 +269,7 @@ Public Class frmProvisionType
       Case "ProvisionType_Add12Terms"
         Me.dgProvisionPeriods.UpdateData()
         dgProvisionPeriods_RemoveHandlers()
-        Using BO As New DataObject.ProvisionType(Common.ConnectionKey)
+        Using BO As New ProvisionType(Common.ConnectionKey)
           BO.GetNewProvisionPeriods(cbxAcademicYear.Value, ParameterEducation.tblParameterEducation(Common.ConnectionKey).StartAcademicYearMonth, m_DefineProvisionBreaks, "12", Me.tblProvisionType)
         End Using
         Me.Modified = True
@@ -362,7 +362,7 @@ Public Class frmProvisionType
     Dim provisionTypeID As System.Guid
 
     Dim provisionTypeList As List(Of DataObject.dtoProvisionTypeLookup)
-    Using ep As New DataObject.ProvisionType(Common.ConnectionKey)
+    Using ep As New ProvisionType(Common.ConnectionKey)
       provisionTypeList = ep.ProvisionTypeLookup(False, False, "T")
     End Using
 

@@ -101,7 +101,7 @@ Partial Public Class frmPupilApplication
             Tortenix.Dashboard.ComboLookup.LookupResourceGroup(cbxResource)
             m_htTeachers = New Hashtable()
             Dim lstTeacher As List(Of Tortenix.DataObject.dtoTeacherLookup)
-            Using oTeacher As New Tortenix.Manager.DataProxy.Teacher(ConnectionKey)
+            Using oTeacher As New Teacher(ConnectionKey)
                 lstTeacher = oTeacher.TeacherLookup(False)
             End Using
 
@@ -134,8 +134,8 @@ Partial Public Class frmPupilApplication
     ''' </summary>
     Public Function CanShow() As Boolean
 
-        Using oCentre As New Manager.DataProxy.Centre(ConnectionKey)
-            Using oSchool As New Manager.DataProxy.School(ConnectionKey)
+        Using oCentre As New Centre(ConnectionKey)
+            Using oSchool As New School(ConnectionKey)
 
                 If m_CustomerType = "S" Then
                     If oSchool.SchoolLookup(False).Count = 0 Then
@@ -229,7 +229,7 @@ Partial Public Class frmPupilApplication
         ' rate hides it.
         If cbxActivityRate.Value IsNot Nothing AndAlso cbxActivityRate.Value <> Guid.Empty Then
             Dim oActivityRate As tblActivityRate
-            Using oActivityRateMngr As New Tortenix.Manager.DataProxy.ActivityRate(ConnectionKey)
+            Using oActivityRateMngr As New ActivityRate(ConnectionKey)
                 oActivityRate = oActivityRateMngr.GetActivityRate(cbxActivityRate.Value)
             End Using
 

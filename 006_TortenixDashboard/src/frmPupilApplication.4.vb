@@ -138,7 +138,7 @@ Partial Public Class frmPupilApplication
                         ' These existing tuitions serve two purposes. They are used for the
                         ' duplicate check below, and they are saved again with the new tuition at
                         ' UpdatePupilTuitionList.
-                        newTuitionList = oPupilTuitionCmd.GetPupilTuitionByPupil(m_tblPupilApplication.PupilID, False)
+                        newTuitionList = oPupilTuitionCmd.GetPupilTuitionByPupilID(m_tblPupilApplication.PupilID, False)
                     End Using
 
                     newActivityPlanList.Add(oActivityPlan)

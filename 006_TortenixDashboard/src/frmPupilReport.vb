@@ -35,24 +35,24 @@ Public Class frmPupilReport
         InitializeComponent()
 
         ' Lookups are fetched once here and reused for every Display call and every grid row.
-        Using API As New Tortenix.CoreV4.Teacher(Tortenix.CoreV4.Common.ConnectionKey)
+        Using API As New Teacher(Tortenix.CoreV4.Common.ConnectionKey)
             m_dtoTeacherLookupList = API.TeacherLookup(True)
         End Using
 
-        Using API As New Tortenix.CoreV4.ReportTechnique(Tortenix.CoreV4.Common.ConnectionKey)
+        Using API As New ReportTechnique(Tortenix.CoreV4.Common.ConnectionKey)
             m_dtoReportTechniqueLookupList = API.ReportTechniqueLookup(True)
         End Using
 
-        Using API As New Tortenix.CoreV4.ReportDiscipline(Tortenix.CoreV4.Common.ConnectionKey)
+        Using API As New ReportDiscipline(Tortenix.CoreV4.Common.ConnectionKey)
             m_dtoReportDisciplineLookupList = API.DisciplineLookup(True)
         End Using
 
         cmComments = New ContextMenu
-        Using API As New Tortenix.CoreV4.ReportCommentCategory(Tortenix.CoreV4.Common.ConnectionKey)
+        Using API As New ReportCommentCategory(Tortenix.CoreV4.Common.ConnectionKey)
             m_dtoReportCommentCategoryLookupList = API.ReportCommentCategoryLookup(False)
         End Using
 
-        Using API As New Tortenix.CoreV4.ReportComment(Tortenix.CoreV4.Common.ConnectionKey)
+        Using API As New ReportComment(Tortenix.CoreV4.Common.ConnectionKey)
             m_dtoReportCommentLookupList = API.ReportCommentLookup(False)
         End Using
 
@@ -72,7 +72,7 @@ Public Class frmPupilReport
         ComboLookup.LookupReportLevel(cbxLevel)
 
         m_PupilID = PupilID
-        Using API As New Tortenix.CoreV4.Contact(Tortenix.CoreV4.Common.ConnectionKey)
+        Using API As New Contact(Tortenix.CoreV4.Common.ConnectionKey)
             m_tblPupilContact = API.GetContact(m_PupilID)
         End Using
 
@@ -83,7 +83,7 @@ Public Class frmPupilReport
 
         '' Bind Teacher Details
 
-        Using API As New Tortenix.CoreV4.Contact(Tortenix.CoreV4.Common.ConnectionKey)
+        Using API As New Contact(Tortenix.CoreV4.Common.ConnectionKey)
             ' AuthorisedBy and Teacher are optional; an empty value leaves the label blank and
             ' skips the contact lookup.
             If m_dtoPupilReport.AuthorisedBy.HasValue Then
@@ -111,7 +111,7 @@ Public Class frmPupilReport
         Dim PupilProvisionLevelList As List(Of Tortenix.DataObject.Models.tblReportPupilProvisionLevel)
 
         '' Get Pupil Report Result
-        Using API As New Tortenix.CoreV4.Pupil(Tortenix.CoreV4.Common.ConnectionKey)
+        Using API As New Pupil(Tortenix.CoreV4.Common.ConnectionKey)
             PupilProvisionLevelList = API.GetReportPupilProvisionLevelList(m_PupilProvisionID)
         End Using
 

@@ -50,7 +50,7 @@ Public Class frmPupilSubscriptionApplication
 
         Dim lstTeacher As New List(Of dtoTeacherLookup)
         m_htTeachers = New Hashtable
-        Using objTeacher As New Core.Teacher(CoreV4.Common.ConnectionKey)
+        Using objTeacher As New Teacher(CoreV4.Common.ConnectionKey)
             lstTeacher = objTeacher.TeacherLookup(False)
         End Using
         For Each row As dtoTeacherLookup In lstTeacher

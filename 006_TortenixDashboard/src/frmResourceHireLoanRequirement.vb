@@ -279,7 +279,7 @@ Public Class frmResourceHireLoanRequirement
                 tblBillingType = dal.GetBillingType(m_tblResourceHireLoan.BillingType)
             End Using
 
-            Using dal As New DataProxy.Resource(Common.ConnectionKey)
+            Using dal As New Resource(Common.ConnectionKey)
                 ' The remission is passed only while its box is ticked. A value left in the hidden
                 ' combo is ignored.
                 If chkRemission.Checked Then

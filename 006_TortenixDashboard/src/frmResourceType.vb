@@ -55,7 +55,7 @@ Public Class frmResourceType
 
                 SyncLookupView(ID)
 
-                Using dao As New DataObject.ResourceType(ConnectionKey)
+                Using dao As New ResourceType(ConnectionKey)
                     tblResourceType = dao.GetResourceType(ID)
                 End Using
 
@@ -108,7 +108,7 @@ Public Class frmResourceType
 
     Public Overrides Function ValidateData() As String
 
-        Using dao As New DataObject.ResourceType(ConnectionKey)
+        Using dao As New ResourceType(ConnectionKey)
             ValidateData = dao.ValidateResourceType(tblResourceType)
         End Using
 
@@ -152,7 +152,7 @@ Public Class frmResourceType
             End If
 
 
-            Using dao As New DataObject.ResourceType(ConnectionKey)
+            Using dao As New ResourceType(ConnectionKey)
                 dao.UpdateResourceType(UpdateContext, tblResourceType)
             End Using
 
@@ -188,7 +188,7 @@ Public Class frmResourceType
 
         If tblResourceType.ChangeTracker.State <> DataObject.Models.ObjectState.Added Then
 
-            Using dao As New DataObject.Resource(ConnectionKey)
+            Using dao As New Resource(ConnectionKey)
                 rs = New ComponentModel.BindingList(Of dtoResourceLookup)(dao.ResourceLookup(False, "ResourceType", tblResourceType.ResourceType))
             End Using
 

@@ -249,7 +249,7 @@ Partial Public Class frmSchool
                 SyncLookupView(ID)
 
                 ' Get the associated DataObject.Models object
-                Using lSchool As New Tortenix.CoreV4.School(Common.ConnectionKey)
+                Using lSchool As New School(Common.ConnectionKey)
                     tblSchool = lSchool.GetSchoolWithContactAndDebtor(ID)
                 End Using
                 ' If the DataObject.Models object is nothing then there not a school for this contact, let create one.
@@ -257,7 +257,7 @@ Partial Public Class frmSchool
                     tblSchool = New DataObject.Models.tblSchool
                     ConvertFromContact = True
                     ' Get the associated DataObject.Models object
-                    Using lContact As New Tortenix.CoreV4.Contact(Common.ConnectionKey)
+                    Using lContact As New Contact(Common.ConnectionKey)
                         tblSchool.tblContactBySchoolID = lContact.GetContact(ID)
                     End Using
                 Else

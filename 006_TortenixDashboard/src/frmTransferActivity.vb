@@ -30,22 +30,22 @@ Public Class frmTransferActivity
         Select Case UltraOptionSet1.Value
             Case 0
                 'Activities
-                Using oAct As New DataObject.Activity(CoreV4.Common.ConnectionKey)
+                Using oAct As New Activity(CoreV4.Common.ConnectionKey)
                     oAct.TransferActivity(sKey, cbxTransferFrom.Value, cbxTransferTo.Value)
                 End Using
             Case 1
                 'Ethnic Groups
-                Using oEthnicGroup As New DataObject.EthnicGroup(CoreV4.Common.ConnectionKey)
+                Using oEthnicGroup As New EthnicGroup(CoreV4.Common.ConnectionKey)
                     oEthnicGroup.TransferEthnicGroup(sKey, cbxTransferFrom.Value, cbxTransferTo.Value)
                 End Using
             Case 2
                 'Register Key
-                Using oRegisterKey As New DataObject.RegisterKey(CoreV4.Common.ConnectionKey)
+                Using oRegisterKey As New RegisterKey(CoreV4.Common.ConnectionKey)
                     oRegisterKey.TransferRegisterKey(sKey, cbxTransferFrom.Value, cbxTransferTo.Value)
                 End Using
             Case 3
                 'Task Result
-                Using oTaskResult As New DataObject.TaskResult(CoreV4.Common.ConnectionKey)
+                Using oTaskResult As New TaskResult(CoreV4.Common.ConnectionKey)
                     oTaskResult.TransferTaskResult(sKey, cbxTransferFrom.Value, cbxTransferTo.Value)
                 End Using
         End Select
