@@ -419,7 +419,7 @@ Partial Public Class ActivityPlanYearViewModel
     Public ReadOnly Property AcademicYear_DefaultFirstSession_Formatted As String
         Get
             Dim dsc As String = ""
-            If UserGetFormattedValue(funcName:="AcademicYear_DefaultFirstSession", formattedValue:=dsc) = False Then
+            If UserGetFormattedValue("AcademicYear_DefaultFirstSession", formattedValue:=dsc) = False Then
                 ' When no academic year is selected, this formats Date.MinValue, giving
                 ' "01-Jan-01" under an English UI culture. It uses CurrentUICulture, so the
                 ' month abbreviation follows the UI language and not CurrentCulture.
@@ -592,7 +592,7 @@ Partial Public Class ActivityPlanYearViewModel
     Public ReadOnly Property AcademicYear_OpenOrganisationInvoicing_Formatted As String
         Get
             Dim dsc As String = ""
-            If UserGetFormattedValue(funcName:="AcademicYear_OpenOrganisationInvoicing", formattedValue:=dsc) = False Then
+            If UserGetFormattedValue("AcademicYear_OpenOrganisationInvoicing", formattedValue:=dsc) = False Then
                 ' With no value, the formatted text stays empty rather than showing a
                 ' placeholder date. A user-supplied formatted value is used as it is,
                 ' including an empty one.
@@ -651,7 +651,7 @@ Partial Public Class ActivityPlanYearViewModel
     Public ReadOnly Property AcademicYear_OpenIndividualInvoicing_Formatted As String
         Get
             Dim dsc As String = ""
-            If UserGetFormattedValue(funcName:="AcademicYear_OpenIndividualInvoicing", formattedValue:=dsc) = False Then
+            If UserGetFormattedValue("AcademicYear_OpenIndividualInvoicing", formattedValue:=dsc) = False Then
                 If Me.AcademicYear_OpenIndividualInvoicing.HasValue Then
                     dsc = String.Format(Threading.Thread.CurrentThread.CurrentUICulture, "{0:dd-MMM-yy}", Me.AcademicYear_OpenIndividualInvoicing)
                 End If
@@ -704,7 +704,7 @@ Partial Public Class ActivityPlanYearViewModel
     Public ReadOnly Property AcademicYear_OpenOrganisationApplicationInvoicing_Formatted As String
         Get
             Dim dsc As String = ""
-            If UserGetFormattedValue(funcName:="AcademicYear_OpenOrganisationApplicationInvoicing", formattedValue:=dsc) = False Then
+            If UserGetFormattedValue("AcademicYear_OpenOrganisationApplicationInvoicing", formattedValue:=dsc) = False Then
                 If Me.AcademicYear_OpenOrganisationApplicationInvoicing.HasValue Then
                     dsc = String.Format(Threading.Thread.CurrentThread.CurrentUICulture, "{0:dd-MMM-yy}", Me.AcademicYear_OpenOrganisationApplicationInvoicing)
                 End If
@@ -757,7 +757,7 @@ Partial Public Class ActivityPlanYearViewModel
     Public ReadOnly Property AcademicYear_OpenIndividualApplicationInvoicing_Formatted As String
         Get
             Dim dsc As String = ""
-            If UserGetFormattedValue(funcName:="AcademicYear_OpenIndividualApplicationInvoicing", formattedValue:=dsc) = False Then
+            If UserGetFormattedValue("AcademicYear_OpenIndividualApplicationInvoicing", formattedValue:=dsc) = False Then
                 If Me.AcademicYear_OpenIndividualApplicationInvoicing.HasValue Then
                     dsc = String.Format(Threading.Thread.CurrentThread.CurrentUICulture, "{0:dd-MMM-yy}", Me.AcademicYear_OpenIndividualApplicationInvoicing)
                 End If

@@ -81,7 +81,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
                 Me.Modified = True
                 ' OldValue was read before ChangePropertyValue ran, so PropertyModified gets the
                 ' value from before the edit.
-                PropertyModified(Name:="ActivityLevel", OldValue:=OldValue)
+                PropertyModified("ActivityLevel", OldValue:=OldValue)
             End If
         End Set
     End Property
@@ -117,7 +117,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
             ' ActivityLevel_Visible and never this property.
             RaisePropertyChanged("ActivityLevel_IsChecked")
             RaisePropertyChanged("ActivityLevel_Visible")
-            PropertyModified(Name:="ActivityLevel_IsChecked", OldValue:=OldValue)
+            PropertyModified("ActivityLevel_IsChecked", OldValue:=OldValue)
         End Set
     End Property
 
@@ -193,7 +193,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
                     ParentCollection.Modified = True
                 End If
                 Me.Modified = True
-                PropertyModified(Name:="ActivitySection", OldValue:=OldValue)
+                PropertyModified("ActivitySection", OldValue:=OldValue)
             End If
         End Set
     End Property
@@ -226,7 +226,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
             ' Raised by hand, because the ActivitySection setter does not raise this property.
             RaisePropertyChanged("ActivitySection_IsChecked")
             RaisePropertyChanged("ActivitySection_Visible")
-            PropertyModified(Name:="ActivitySection_IsChecked", OldValue:=OldValue)
+            PropertyModified("ActivitySection_IsChecked", OldValue:=OldValue)
         End Set
     End Property
 
@@ -292,7 +292,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
                     ParentCollection.Modified = True
                 End If
                 Me.Modified = True
-                PropertyModified(Name:="AgeFrom", OldValue:=OldValue)
+                PropertyModified("AgeFrom", OldValue:=OldValue)
             End If
         End Set
     End Property
@@ -367,7 +367,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
                     ParentCollection.Modified = True
                 End If
                 Me.Modified = True
-                PropertyModified(Name:="AgeTo", OldValue:=OldValue)
+                PropertyModified("AgeTo", OldValue:=OldValue)
             End If
         End Set
     End Property
@@ -442,7 +442,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
                     ParentCollection.Modified = True
                 End If
                 Me.Modified = True
-                PropertyModified(Name:="Audience", OldValue:=OldValue)
+                PropertyModified("Audience", OldValue:=OldValue)
             End If
         End Set
     End Property
@@ -521,7 +521,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
                     ParentCollection.Modified = True
                 End If
                 Me.Modified = True
-                PropertyModified(Name:="ContactName", OldValue:=OldValue)
+                PropertyModified("ContactName", OldValue:=OldValue)
             End If
         End Set
     End Property
@@ -598,7 +598,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
                     ParentCollection.Modified = True
                 End If
                 Me.Modified = True
-                PropertyModified(Name:="FullDsc", OldValue:=OldValue)
+                PropertyModified("FullDsc", OldValue:=OldValue)
             End If
         End Set
     End Property
@@ -676,7 +676,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
                     ParentCollection.Modified = True
                 End If
                 Me.Modified = True
-                PropertyModified(Name:="GroupDsc", OldValue:=OldValue)
+                PropertyModified("GroupDsc", OldValue:=OldValue)
             End If
         End Set
     End Property
@@ -757,7 +757,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
                     ParentCollection.Modified = True
                 End If
                 Me.Modified = True
-                PropertyModified(Name:="GroupID", OldValue:=OldValue)
+                PropertyModified("GroupID", OldValue:=OldValue)
             End If
         End Set
     End Property
@@ -830,7 +830,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
                     ParentCollection.Modified = True
                 End If
                 Me.Modified = True
-                PropertyModified(Name:="MinimumRequirements", OldValue:=OldValue)
+                PropertyModified("MinimumRequirements", OldValue:=OldValue)
             End If
         End Set
     End Property
@@ -908,7 +908,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
                     ParentCollection.Modified = True
                 End If
                 Me.Modified = True
-                PropertyModified(Name:="ServiceType", OldValue:=OldValue)
+                PropertyModified("ServiceType", OldValue:=OldValue)
             End If
         End Set
     End Property

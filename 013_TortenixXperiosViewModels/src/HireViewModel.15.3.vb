@@ -25,7 +25,7 @@ Partial Public Class HireViewModel
 
             ' A True result means the hook already put the text in formattedValue, so the default
             ' formatting below is skipped.
-            If UserGetFormattedValue("Debtor_LastPaymentReminder", formatValue:=formattedValue) = False Then
+            If UserGetFormattedValue("Debtor_LastPaymentReminder", formattedValue) = False Then
                 If Debtor_LastPaymentReminder.HasValue Then
                     ' The month abbreviation follows the UI culture. In an English culture, 1
                     ' January 2000 shows as "01-Jan-00". With no value the text stays empty.
@@ -95,7 +95,7 @@ Partial Public Class HireViewModel
         Get
             Dim formattedValue As String = ""
 
-            If UserGetFormattedValue("Debtor_OutstandingBalance", formatValue:=formattedValue) = False Then
+            If UserGetFormattedValue("Debtor_OutstandingBalance", formattedValue) = False Then
                 ' "c" is formatted with the current culture, not the UI culture used for the
                 ' dates. For example, 1234.5 shows as "£1,234.50" under en-GB.
                 formattedValue = String.Format("{0:c}", Debtor_OutstandingBalance)
@@ -157,7 +157,7 @@ Partial Public Class HireViewModel
         Get
             Dim formattedValue As String = ""
 
-            If UserGetFormattedValue("Debtor_ScheduledPayments", formatValue:=formattedValue) = False Then
+            If UserGetFormattedValue("Debtor_ScheduledPayments", formattedValue) = False Then
                 formattedValue = String.Format("{0:c}", Debtor_ScheduledPayments)
             End If
 
@@ -219,7 +219,7 @@ Partial Public Class HireViewModel
         Get
             Dim formattedValue As String = ""
 
-            If UserGetFormattedValue("Debtor_LastInvoiceDate", formatValue:=formattedValue) = False Then
+            If UserGetFormattedValue("Debtor_LastInvoiceDate", formattedValue) = False Then
                 If Debtor_LastInvoiceDate.HasValue Then
                     formattedValue = String.Format(CultureInfo.CurrentUICulture, "{0:dd-MMM-yy}", Debtor_LastInvoiceDate)
                 End If
@@ -279,7 +279,7 @@ Partial Public Class HireViewModel
         Get
             Dim formattedValue As String = ""
 
-            If UserGetFormattedValue("Debtor_LastPaymentDate", formatValue:=formattedValue) = False Then
+            If UserGetFormattedValue("Debtor_LastPaymentDate", formattedValue) = False Then
                 If Debtor_LastPaymentDate.HasValue Then
                     formattedValue = String.Format(CultureInfo.CurrentUICulture, "{0:dd-MMM-yy}", Debtor_LastPaymentDate)
                 End If
@@ -344,7 +344,7 @@ Partial Public Class HireViewModel
         Get
             Dim formattedValue As String = ""
 
-            If UserGetFormattedValue("Debtor_LastCardPaymentStatus", formatValue:=formattedValue) = False Then
+            If UserGetFormattedValue("Debtor_LastCardPaymentStatus", formattedValue) = False Then
                 ' A missing status gives blank text.
                 If Debtor_LastCardPaymentStatus Is Nothing Then
                     formattedValue = ""

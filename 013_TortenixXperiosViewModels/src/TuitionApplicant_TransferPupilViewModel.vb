@@ -129,7 +129,7 @@ Partial Public Class TuitionApplicant_TransferPupilViewModel
         ' Only attached items mark the parent collection as modified.
         If Attached Then ParentCollection.Modified = True
         Modified = True
-        PropertyModified("ErrorMessage", Before, Notify:=True)
+        PropertyModified("ErrorMessage", Before, True)
       End If
     End Set
   End Property
@@ -193,7 +193,7 @@ Partial Public Class TuitionApplicant_TransferPupilViewModel
       ItemModel.MarkAsModified()
       If Attached Then ParentCollection.Modified = True
       Modified = True
-      PropertyModified("ErrorNumber", Before, Notify:=True)
+      PropertyModified("ErrorNumber", Before, True)
     End Set
   End Property
   Public ReadOnly Property ErrorNumber_Label As String
@@ -218,7 +218,7 @@ Partial Public Class TuitionApplicant_TransferPupilViewModel
       End If
       RaisePropertyChanged("ErrorNumber_IsChecked")
       RaisePropertyChanged("ErrorNumber_Visible")
-      PropertyModified("ErrorNumber_IsChecked", Before, Notify:=True)
+      PropertyModified("ErrorNumber_IsChecked", Before, True)
     End Set
   End Property
   Public ReadOnly Property ErrorNumber_Visible As Boolean
@@ -271,7 +271,7 @@ Partial Public Class TuitionApplicant_TransferPupilViewModel
       ItemModel.MarkAsModified()
       If Attached Then ParentCollection.Modified = True
       Modified = True
-      PropertyModified("NoOfDiaryRecordsAdded", Before, Notify:=True)
+      PropertyModified("NoOfDiaryRecordsAdded", Before, True)
     End Set
   End Property
   Public ReadOnly Property NoOfDiaryRecordsAdded_Label As String

@@ -42,6 +42,13 @@ Partial Public Class BaseViewModel
     End Sub
 
     ''' <summary>
+    ''' The abbreviation that V5's record cards and lookups show for a description.
+    ''' </summary>
+    Public Shared Function GetAbbreviation(Description As String) As String
+        Return Global.Tortenix.Xperios.Core.CoreFunctions.GetAbbreviation(Description)
+    End Function
+
+    ''' <summary>
     ''' Finds the property by a linear, case-sensitive name scan. With no match it returns Nothing,
     ''' which is the default of T (0 for Integer). A failing getter or cast is rethrown wrapped,
     ''' with the inner exception kept.
