@@ -109,4 +109,13 @@ Public Class XperiosProxyTests
         Await LocalDatabase.CloseConnections()
     End Function
 
+    ' The cache sync finds each table's proxy and its methods by name in the data proxy assembly.
+    <Fact>
+    Public Sub SyncFindsATablesProxyByName()
+        ProxyHelper.DataProxyAssembly = GetType(AcademicYearTermProxy).Assembly
+        Assert.NotNull(ProxyHelper.GetProxyGetValidateMethod("AcademicYearTerm"))
+        Assert.NotNull(ProxyHelper.GetProxyGetToSyncMethod("AcademicYearTerm"))
+        Assert.Null(ProxyHelper.GetProxyGetValidateMethod("NoSuchTable"))
+    End Sub
+
 End Class
