@@ -17,7 +17,7 @@ Public Class DataImportField
 	''' Required, ConditionallyRequired and MustExist default to False, so a field is optional
 	''' unless the caller passes them.
 	''' </summary>
-	Public Sub New(ByVal ImportType As Byte, ByVal TableName As String, ByVal TableColName As String, FieldName As String, DataType As Type, LookupRequired As Boolean, defaultValue As Object, IdColumn As Boolean, TextLength As Integer, Optional ConditionallyRequired As Boolean = False, Optional Required As Boolean = False, Optional MustExist As Boolean = False)
+	Public Sub New(ByVal ImportType As Byte, ByVal TableName As String, ByVal TableColName As String, FieldName As String, DataType As Type, Optional LookupRequired As Boolean = False, Optional defaultValue As Object = Nothing, Optional IdColumn As Boolean = False, Optional TextLength As Integer = 0, Optional ConditionallyRequired As Boolean = False, Optional Required As Boolean = False, Optional MustExist As Boolean = False)
 		Me.ImportType = ImportType
 		Me.TableName = TableName
 		Me.TableColName = TableColName

@@ -16,7 +16,7 @@ Public Class frmGroupBatchFinish
     Public Sub New()
         MyBase.New()
         InitializeComponent()
-        ComboLookup.LookupLeaveReason(cbxLeaveReason)
+        ComboLookup.LookupLeaveReason(cbxLeaveReason, False)
     End Sub
 
     Public Sub Display(ByVal tblGroup As DataObject.Models.tblGroup)

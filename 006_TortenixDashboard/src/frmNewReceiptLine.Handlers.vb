@@ -328,7 +328,7 @@ Partial Public Class frmNewReceiptLine
             Exit Sub
         End If
         ' The same invoice is not read twice.
-        If m_tblInvoice IsNot Nothing AndAlso m_InvoiceId <> Guid.Empty AndAlso CStr(m_tblInvoice.InvoiceNo) = txtInvoiceNo.Text Then Exit Sub
+        If m_tblInvoice IsNot Nothing AndAlso m_InvoiceId <> Guid.Empty AndAlso CStr(m_tblInvoice.TransNo) = txtInvoiceNo.Text Then Exit Sub
         GetInvoice()
     End Sub
 

@@ -183,7 +183,7 @@ Partial Public Class frmPupil
             cbxEthnicGroup.Visible = False
             btnEMS.Visible = False
         End If
-        AddPrintMenuItem("PrintPupilTimetable", "Print Pupil Timetable", "Print Pupil Timetable", "Print", AddressOf getReportParameters, True)
+        AddPrintMenuItem("PrintPupilTimetable", "Print Pupil Timetable", "Print Pupil Timetable", "Print", New dgetReportParameters(AddressOf getReportParameters), True)
 
         Me.ActiveControl = txtPupilName
 

@@ -259,7 +259,7 @@ Partial Public Class frmRecordCardBase
 
 #Region "Ribbon Formatting Functions"
 
-    Protected Friend Function AddRibbonTab(ByVal Key As String, ByVal Description As String, ByVal Visible As Boolean) As RibbonTab
+    Protected Friend Function AddRibbonTab(ByVal Key As String, ByVal Description As String, Optional ByVal Visible As Boolean = False) As RibbonTab
         ' ----------------------------------------------------------------------------------------------------------------------------------------
         ' Purpose - Add a Ribbon Tab to the Webstar Ribbon 
         '         - This is so that items can be moved from function to function

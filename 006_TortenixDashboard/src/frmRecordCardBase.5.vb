@@ -44,7 +44,7 @@ Partial Public Class frmRecordCardBase
         Next
         Return True
     End Function
-    Protected Sub FormDataChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Protected Sub FormDataChanged(Optional ByVal sender As Object = Nothing, Optional ByVal e As System.EventArgs = Nothing)
         ' Handler that marks the card as edited.
         Modified = True
     End Sub
