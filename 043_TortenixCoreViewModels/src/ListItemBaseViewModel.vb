@@ -89,6 +89,14 @@ Public MustInherit Class ListItemBaseViewModel : Inherits UpdateableViewModel : 
         Return False
     End Function
 
+    ''' <summary>
+    ''' User code's say on a field's change: whether PropertyModified marks the item as modified.
+    ''' With no user code every change does.
+    ''' </summary>
+    Public Overridable Function UserPropertyChanged(Of P)(PropertyName As String, OldValue As P, NewValue As P) As Boolean
+        Return True
+    End Function
+
     Public Overridable Function GetAvailableLK(Of ListType As ILKBaseViewModel)() As IEnumerable(Of ListType) Implements IListItemBaseViewModel.GetAvailableLK
         Return Nothing
     End Function

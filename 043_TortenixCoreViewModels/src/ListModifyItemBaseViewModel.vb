@@ -48,6 +48,10 @@ Partial Public MustInherit Class ListModifyItemBaseViewModel
     Protected Overridable Sub LookupPopulated(ByVal LookupName As String)
     End Sub
 
+    ''' <summary>Handler for the lists of an item's linked tables, as on the record card base.</summary>
+    Protected Overridable Sub LinkedTable_CollectionChanged(sender As Object, e As EventArgs)
+    End Sub
+
     ''' <summary>Initialises the LookupViewModel.</summary>
     Protected Overridable Sub InitLookupViewModel() Implements IListModifyItemBaseViewModel.InitLookupViewModel
     End Sub

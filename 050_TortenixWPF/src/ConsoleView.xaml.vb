@@ -34,7 +34,7 @@ Public Class ConsoleView
     If Not ConsoleViewModel.OKToCloseSoftware Then
 
       If EnsembleViewModel.ConsoleViewModel.CollectionDisplayContainerViewModel IsNot Nothing Then
-        EnsembleViewModel.ConsoleViewModel.CollectionDisplayContainerViewModel.EndSession()
+        EnsembleViewModel.ConsoleViewModel.CollectionDisplayContainerViewModel.DisplayPanelCollectionViewModel.EndAllSessions()
       End If
 
       ' A failed database close keeps the window open, though the session has already ended.

@@ -423,6 +423,185 @@ Partial Public Class SpreadsheetImportViewModel
         End Try
         Return False
     End Function
+    ''' <summary>
+    ''' Reads one sheet row through the mapped columns into a new record of the sheet's type and
+    ''' checks each cell against its property's Import rules, logging every failed rule against its
+    ''' cell. Only the named arguments written on a property count, as in ValidateExcel, so Unique
+    ''' is checked only where it is written. A row that passes has the record's own Validate run on
+    ''' it. The record is added to DataModelList either way, in sheet order. False, which stops
+    ''' validation, is returned only when Validate reports a failed check (code 1).
+    ''' </summary>
+    Private Async Function ValidateRow(Of T As {IImportModel, New})(ByVal row As WorksheetRow) As Task(Of Boolean)
+        Dim ImportItem As New T
+        Dim RowOk As Boolean = True
+        ' RowNo is one-based: the later stages log against RowNo - 1.
+        ImportItem.RowNo = (row.Index + 1).ToString
+        Dim Groups As New Dictionary(Of Integer, List(Of String))
+        Dim GroupsFilled As New List(Of Integer)
+
+        For Each ColMap In ColProperties.Values
+            Dim Prop As PropertyInfo = ColMap.ColPropertyInfo
+            Dim Rules As Dictionary(Of String, Object) = ImportRules(Prop)
+            ' A condition column (Status, say) decides whether the Mandatory and group rules apply
+            ' to this row; the values are pipe separated, and a leading ! means "any but these".
+            Dim Applies As Boolean = ConditionHolds(row, CStr(RuleValue(Rules, "MandatoryConditionColumn", "")), CStr(RuleValue(Rules, "MandatoryConditionValues", "")))
+            Dim GroupNo As Integer = CInt(RuleValue(Rules, "MandatoryGroupNo", 0))
+            Dim Empty As Boolean = IsCellEmpty(row, ColMap.ColNo)
+
+            If GroupNo > 0 AndAlso Applies Then
+                If Not Groups.ContainsKey(GroupNo) Then Groups.Add(GroupNo, New List(Of String))
+                Groups(GroupNo).Add(Prop.Name)
+                If Not Empty Then GroupsFilled.Add(GroupNo)
+            End If
+
+            If Empty Then
+                If CBool(RuleValue(Rules, "Mandatory", False)) AndAlso Applies Then
+                    LogIssue(row.Index, ColMap.ColNo, $"{Prop.Name} must be given")
+                    RowOk = False
+                End If
+                Continue For
+            End If
+
+            Dim CellValue As Object = row.Cells(ColMap.ColNo).Value
+            Dim Text As String = CStr(CellValue).Trim
+
+            If CBool(RuleValue(Rules, "MustBe", False)) Then
+                Dim Allowed As String() = CStr(RuleValue(Rules, "MustBeValues", "")).Split("|"c)
+                If Not Allowed.Contains(Text) Then
+                    LogIssue(row.Index, ColMap.ColNo, $"{Prop.Name} must be one of {String.Join(", ", Allowed)}")
+                    RowOk = False
+                    Continue For
+                End If
+            End If
+            If CBool(RuleValue(Rules, "Email", False)) AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(Text, "^[^@\s]+@[^@\s]+\.[^@\s]+$") Then
+                LogIssue(row.Index, ColMap.ColNo, $"{Prop.Name} is not an email address")
+                RowOk = False
+                Continue For
+            End If
+            If CBool(RuleValue(Rules, "TelNo", False)) Then
+                ' Spaces, dashes, brackets and a leading + may stand between the digits.
+                Dim Digits As String = Text.TrimStart("+"c).Replace(" ", "").Replace("-", "").Replace("(", "").Replace(")", "")
+                If Digits.Length < 10 OrElse Not Digits.All(Function(c) Char.IsDigit(c)) Then
+                    LogIssue(row.Index, ColMap.ColNo, $"{Prop.Name} is not a telephone number")
+                    RowOk = False
+                    Continue For
+                End If
+            End If
+            If CBool(RuleValue(Rules, "PostCode", False)) AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(Text.ToUpper, "^[A-Z]{1,2}[0-9][A-Z0-9]? ?[0-9][A-Z]{2}$") Then
+                LogIssue(row.Index, ColMap.ColNo, $"{Prop.Name} is not a post code")
+                RowOk = False
+                Continue For
+            End If
+            If CBool(RuleValue(Rules, "Day", False)) Then
+                Dim DayNames = Globalization.CultureInfo.InvariantCulture.DateTimeFormat
+                If Not DayNames.DayNames.Concat(DayNames.AbbreviatedDayNames).Any(Function(d) String.Equals(d, Text, StringComparison.OrdinalIgnoreCase)) Then
+                    LogIssue(row.Index, ColMap.ColNo, $"{Prop.Name} is not a day of the week")
+                    RowOk = False
+                    Continue For
+                End If
+            End If
+
+            ' The cell becomes the property's value: a date through the column's date format, a
+            ' mapped value (Y=True|N=False) through its map, anything else by plain conversion.
+            Dim Value As Object
+            Try
+                If Prop.PropertyType Is GetType(Date) OrElse Prop.PropertyType Is GetType(Date?) Then
+                    Dim DateValue As Date? = Nothing
+                    If Not TryResolvedDate(row, ColMap, DateValue) Then
+                        LogIssue(row.Index, ColMap.ColNo, $"{Prop.Name} is not a date")
+                        RowOk = False
+                        Continue For
+                    End If
+                    Value = If(DateValue.HasValue, CObj(DateValue.Value), Nothing)
+                ElseIf CStr(RuleValue(Rules, "MapValues", "")) <> "" Then
+                    Dim Mapped As String = Nothing
+                    For Each Pair In CStr(RuleValue(Rules, "MapValues", "")).Split("|"c)
+                        Dim Parts As String() = Pair.Split("="c)
+                        If Parts(0) = Text Then Mapped = Parts(1)
+                    Next
+                    If Mapped Is Nothing Then
+                        LogIssue(row.Index, ColMap.ColNo, $"{Prop.Name} must be one of {String.Join(", ", CStr(RuleValue(Rules, "MapValues", "")).Split("|"c).Select(Function(p) p.Split("="c)(0)))}")
+                        RowOk = False
+                        Continue For
+                    End If
+                    Value = CTypeDynamic(Mapped, Prop.PropertyType)
+                ElseIf Prop.PropertyType Is GetType(String) Then
+                    Value = Text
+                Else
+                    Value = CTypeDynamic(CellValue, Prop.PropertyType)
+                End If
+            Catch ex As Exception
+                LogIssue(row.Index, ColMap.ColNo, $"{Prop.Name} can't be read from {Text}")
+                RowOk = False
+                Continue For
+            End Try
+
+            If CBool(RuleValue(Rules, "Unique", False)) Then
+                Dim Earlier = DataModelList.FirstOrDefault(Function(m) TypeOf m Is T AndAlso Object.Equals(Prop.GetValue(m), Value))
+                If Earlier IsNot Nothing Then
+                    LogIssue(row.Index, ColMap.ColNo, $"{Prop.Name} {Text} is already on line {Earlier.RowNo}")
+                    RowOk = False
+                End If
+            End If
+
+            If Value IsNot Nothing Then Prop.SetValue(ImportItem, Value)
+        Next
+
+        For Each Group In Groups
+            If Not GroupsFilled.Contains(Group.Key) Then
+                LogIssue(row.Index, -1, $"One of {String.Join(", ", Group.Value)} must be given")
+                RowOk = False
+            End If
+        Next
+
+        Dim CheckFailed As Boolean = False
+        If RowOk Then
+            ' Validate's code 1 marks a check that could not be made (a failed server call), and
+            ' 0 a row that fails its check.
+            Dim ErrorLogger1 = Sub(Code As Integer, ErrorMessage As String)
+                                   If Code = 1 Then CheckFailed = True
+                                   LogIssue(row.Index, -1, ErrorMessage)
+                               End Sub
+            RowOk = Await ImportItem.Validate(ErrorLogger1)
+        End If
+
+        ImportItem.Validated = RowOk
+        DataModelList.Add(ImportItem)
+        Return Not CheckFailed
+    End Function
+    ''' <summary>
+    ''' The named arguments of a property's Import attribute, by name.
+    ''' </summary>
+    Private Function ImportRules(ByVal Prop As PropertyInfo) As Dictionary(Of String, Object)
+        Dim Rules As New Dictionary(Of String, Object)
+        For Each a In Prop.CustomAttributes
+            If a.AttributeType.Name = "Import" Then
+                For Each n In a.NamedArguments
+                    Rules(n.MemberName) = n.TypedValue.Value
+                Next
+            End If
+        Next
+        Return Rules
+    End Function
+    Private Function RuleValue(ByVal Rules As Dictionary(Of String, Object), ByVal Name As String, ByVal DefaultValue As Object) As Object
+        Dim Value As Object = Nothing
+        If Rules.TryGetValue(Name, Value) Then Return Value
+        Return DefaultValue
+    End Function
+    ''' <summary>
+    ''' True when no condition column is named, or when the row's cell in that column holds one of
+    ''' the pipe-separated values (or, with a leading !, none of them).
+    ''' </summary>
+    Private Function ConditionHolds(ByVal row As WorksheetRow, ByVal ConditionColumn As String, ByVal ConditionValues As String) As Boolean
+        If ConditionColumn = "" Then Return True
+        Dim ColMap As SpeadsheetColumnMap = Nothing
+        If Not ColProperties.TryGetValue(ConditionColumn, ColMap) Then Return False
+        Dim Text As String = If(IsCellEmpty(row, ColMap.ColNo), "", CStr(row.Cells(ColMap.ColNo).Value).Trim)
+        If ConditionValues.StartsWith("!") Then
+            Return Not ConditionValues.Substring(1).Split("|"c).Contains(Text)
+        End If
+        Return ConditionValues.Split("|"c).Contains(Text)
+    End Function
     Public Async Function ValidateExcel() As Task(Of Boolean) Implements ISpreadsheetImportViewModel.ValidateExcel
         ' Each run starts from a clean issue list and an empty model list, so results from a
         ' previous run never carry over.
@@ -698,7 +877,7 @@ Partial Public Class SpreadsheetImportViewModel
                                LogIssue(ImportedItem.RowNo - 1, 0, ErrorMessage)
                            End Sub
 
-        Dim RtnVal = Await ImportedItem.CheckCrossReference(Parent.LinkModels, ErrorLogger1)
+        Dim RtnVal = Await ImportedItem.CrossRef(Parent, ErrorLogger1)
         If RtnVal = False Then
             ' A row failure ends the whole cross-reference run. The caller also clears
             ' Processing when it returns.
@@ -801,12 +980,37 @@ Partial Public Class SpreadsheetImportViewModel
         RaisePropertyChanged("DataModelList")
         Return True
     End Function
+    ''' <summary>
+    ''' Commits the records that the rows share, through a new record of the sheet's type. Its
+    ''' ProgressAction first gives a section's record count and title (with 0), then -1 for each record.
+    ''' </summary>
+    Private Async Function CommitDependencyRecords(Of T As {IImportModel})(ByVal ImportObj As T) As Task(Of Boolean)
+
+        Dim ProgressLogger1 = Sub(Count As Integer, Stage As Integer, StageDsc As String)
+                                  If Stage = -1 Then
+                                      ProgressStage += 1
+                                  Else
+                                      MaxStages = Count
+                                      ProgressStage = Stage
+                                      CommitStageDsc = StageDsc
+                                  End If
+                              End Sub
+        Dim ErrorLogger1 = Sub(ErrorMessage As String)
+                               LogIssue(0, 0, ErrorMessage)
+                           End Sub
+        Dim RtnVal = Await ImportObj.CommitDependencyRecords(Parent, ProgressLogger1, ErrorLogger1)
+        If RtnVal = False Then
+            Processing = False
+            Return False
+        End If
+        Return True
+    End Function
     Private Async Function CommitRow(Of T As {IImportModel})(ByVal ImportedItem As T) As Task(Of Boolean)
 
         Dim ErrorLogger1 = Sub(ErrorMessage As String)
                                LogIssue(ImportedItem.RowNo - 1, 0, ErrorMessage)
                            End Sub
-        Dim RtnVal = Await ImportedItem.CommitImportRecord(ErrorLogger1)
+        Dim RtnVal = Await ImportedItem.Commit(Parent, ErrorLogger1)
         If RtnVal = False Then
             Processing = False
             Return False

@@ -14,7 +14,7 @@ Public Class TortenixFormItemView
     ''' Runs at each load, replacing any earlier background with transparent.
     ''' </summary>
     Private Sub TortenixFormItemView_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
-        Me.Background = Windows.Media.Brushes.Transparent
+        Me.Background = Brushes.Transparent
     End Sub
 
 End Class

@@ -17,10 +17,10 @@ Public Class winRecordCardDisplay
 
     ' Closing is refused unless an update is required; the session ends only when the window
     ' actually closes.
-    If Not DirectCast(Me.DataContext, IContainerViewModel).UpdateRequired Then
+    If Not DirectCast(Me.DataContext, IContainerViewModel).UpdateRequiredAsync().Result Then
       e.Cancel = True
     Else
-      DirectCast(Me.DataContext, IContainerViewModel).EndSession()
+      DirectCast(Me.DataContext, IContainerViewModel).DisplayPanelCollectionViewModel.EndAllSessions()
     End If
 
   End Sub

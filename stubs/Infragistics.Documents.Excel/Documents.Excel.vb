@@ -38,6 +38,8 @@ Namespace Infragistics.Documents.Excel
     Partial Public Class WorksheetRow
         Public ReadOnly Property Cells As New WorksheetCellCollection()
         Public Property Height As Integer
+        ''' <summary>The worksheet that holds the row.</summary>
+        Public Property Worksheet As Worksheet
     End Class
 
     Partial Public Class WorksheetRowCollection
@@ -46,12 +48,14 @@ Namespace Infragistics.Documents.Excel
             Get
                 Dim r As WorksheetRow = Nothing
                 If Not m_Rows.TryGetValue(index, r) Then
-                    r = New WorksheetRow()
+                    r = New WorksheetRow() With {.Index = index, .Worksheet = Owner}
+                    r.Cells.OwnerRow = r
                     m_Rows(index) = r
                 End If
                 Return r
             End Get
         End Property
+        Friend Property Owner As Worksheet
         Friend ReadOnly Property Used As SortedDictionary(Of Integer, WorksheetRow)
             Get
                 Return m_Rows
@@ -62,6 +66,8 @@ Namespace Infragistics.Documents.Excel
     Partial Public Class Worksheet
         Friend Sub New(name As String)
             Me.Name = name
+            Rows.Owner = Me
+            Columns.Owner = Me
         End Sub
         Public Property Name As String
         Public ReadOnly Property Rows As New WorksheetRowCollection()

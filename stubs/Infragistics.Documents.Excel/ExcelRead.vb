@@ -1,7 +1,8 @@
 ' Stand-in for more of Infragistics.Documents.Excel of the commercial document library, which can't be
 ' had: walking a worksheet's used rows and cells (each cell knowing its row and column index), a
-' worksheet's columns with their cell format, and the calc engine's conversion of an Excel date
-' number; members the analysis designer of 046 calls to read a spreadsheet.
+' worksheet's columns with their cell format (counted to the last used one and walked), and the calc
+' engine's conversion of an Excel date number; members the analysis designer of 046 and the V5
+' spreadsheet import (050) call to read a spreadsheet.
 
 Namespace Infragistics.Documents.Excel
 
@@ -61,7 +62,9 @@ Namespace Infragistics.Documents.Excel
     End Class
 
     Public Class WorksheetColumnCollection
+        Implements IEnumerable(Of WorksheetColumn)
         Private ReadOnly m_Columns As New SortedDictionary(Of Integer, WorksheetColumn)
+        Friend Property Owner As Worksheet
         Default Public ReadOnly Property Item(index As Integer) As WorksheetColumn
             Get
                 Dim c As WorksheetColumn = Nothing
@@ -72,6 +75,31 @@ Namespace Infragistics.Documents.Excel
                 Return c
             End Get
         End Property
+        ''' <summary>The last used column + 1: the furthest column that a cell of the worksheet fills or that was set up.</summary>
+        Public ReadOnly Property Count As Integer
+            Get
+                Dim last = If(m_Columns.Count > 0, m_Columns.Keys.Max(), -1)
+                If Owner IsNot Nothing Then
+                    For Each row In Owner.Rows.Used.Values
+                        For Each kv In row.Cells.Used
+                            If kv.Key > last AndAlso kv.Value.Value IsNot Nothing Then last = kv.Key
+                        Next
+                    Next
+                End If
+                Return last + 1
+            End Get
+        End Property
+        ''' <summary>The columns from the first to the last used one.</summary>
+        Public Function GetEnumerator() As IEnumerator(Of WorksheetColumn) Implements IEnumerable(Of WorksheetColumn).GetEnumerator
+            Dim columns As New List(Of WorksheetColumn)
+            For i = 0 To Count - 1
+                columns.Add(Item(i))
+            Next
+            Return columns.GetEnumerator()
+        End Function
+        Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
+            Return GetEnumerator()
+        End Function
     End Class
 
     Partial Public Class Worksheet

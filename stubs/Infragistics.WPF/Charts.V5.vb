@@ -1,5 +1,6 @@
 ' Stands in for members of the commercial WPF control library (Infragistics.Controls.Charts, Infragistics theming)
-' that the V5 views (050) name in XAML: the pie chart's OthersCategoryThreshold and the Theme brushes set on a legend.
+' that the V5 views (050) name in XAML: the pie chart's OthersCategoryThreshold, the legend's Source and the Theme
+' brushes set on a legend.
 
 Namespace Infragistics.Controls.Charts
 
@@ -16,6 +17,29 @@ Namespace Infragistics.Controls.Charts
                 SetValue(OthersCategoryThresholdProperty, value)
             End Set
         End Property
+    End Class
+
+    Partial Public Class ItemLegend
+        ''' <summary>The pie chart whose slices the legend lists: setting it makes this the chart's Legend.</summary>
+        Public Shared ReadOnly SourceProperty As DependencyProperty = DependencyProperty.Register(
+            "Source", GetType(XamPieChart), GetType(ItemLegend), New PropertyMetadata(Nothing, AddressOf OnSourceChanged))
+
+        Public Property Source As XamPieChart
+            Get
+                Return DirectCast(GetValue(SourceProperty), XamPieChart)
+            End Get
+            Set(value As XamPieChart)
+                SetValue(SourceProperty, value)
+            End Set
+        End Property
+
+        Private Shared Sub OnSourceChanged(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
+            Dim legend = DirectCast(d, ItemLegend)
+            Dim oldChart = TryCast(e.OldValue, XamPieChart)
+            If oldChart IsNot Nothing AndAlso oldChart.Legend Is legend Then oldChart.Legend = Nothing
+            Dim newChart = TryCast(e.NewValue, XamPieChart)
+            If newChart IsNot Nothing Then newChart.Legend = legend
+        End Sub
     End Class
 
 End Namespace
