@@ -438,6 +438,7 @@ Public Class DataEnums
         WorldPay = 2
         SagePay = 3
         StripeDD = 4
+        StripeDirectDebit = StripeDD
         WorldPayGateway = 5
         CivicaIcon = 6
         GlobalPayments = 7

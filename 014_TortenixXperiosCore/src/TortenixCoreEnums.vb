@@ -1058,6 +1058,7 @@ Public Class TortenixCoreEnums
         Add_Edit = AddMode
         Add_New = AddMode
         Add_Popup = AddMode
+        AddNewItem = AddMode
         AddChildRec = AddMode
         AddForm = AddMode
         AddNew = AddMode
@@ -1167,6 +1168,7 @@ Public Class TortenixCoreEnums
         ViewInLists = ListMode
         ViewList = ListMode
         Lookup = LookupMode
+        Look = LookupMode
         LookupEditor = LookupMode
         LookupSearchMode = LookupMode
         LookupView = LookupMode
@@ -1316,6 +1318,7 @@ Public Class TortenixCoreEnums
         ReadOnlyView = ViewMode
         ReadView = ViewMode
         ReadWrite = ViewMode
+        ViewReadWrite = ViewMode
         Record = ViewMode
         RecordCard = ViewMode
         RecordCardViewMode = ViewMode
@@ -1352,6 +1355,7 @@ Public Class TortenixCoreEnums
         SystemView = ViewMode
         Table = ViewMode
         TableView = ViewMode
+        ViewModeTable = ViewMode
         TabularView = ViewMode
         TestModeView = ViewMode
         TextBoxes = ViewMode
@@ -1486,6 +1490,8 @@ Public Class TortenixCoreEnums
         Tabular = ListMode
         Read_Only_Mode = ViewMode
         View_DisplayModeOnly = ViewMode
+        Update_ReadOnly = ViewMode
+        EditValue = EditMode
     End Enum
 
     Public Enum NotificationTypeEnum
@@ -1507,6 +1513,13 @@ Public Class TortenixCoreEnums
 
     Public Enum ActionEnum
         View = ViewModeEnum.ViewMode
+    End Enum
+
+    Public Enum AssistanceOperationModeEnum
+        AssistanceRequired = 0
+        AssistanceProvided = 1
+        AssistanceManager = 2
+        AssistanceDesk = 3
     End Enum
 
     Public Enum BaseEditModeEnum
@@ -1692,6 +1705,8 @@ Public Class TortenixCoreEnums
         vmViewMode = ViewModeEnum.ViewMode
         Grid = ViewModeEnum.ListMode
         Browse = ViewModeEnum.ViewMode
+        AddNew = ViewModeEnum.AddMode
+        Edit = ViewModeEnum.EditMode
     End Enum
 
     Public Enum eViewMode
@@ -1736,6 +1751,7 @@ Public Class TortenixCoreEnums
         AddMode = ViewModeEnum.AddMode
         Browse = ViewModeEnum.ViewMode
         View = ViewModeEnum.ViewMode
+        [ReadOnly] = ViewModeEnum.ViewMode
     End Enum
 
     Public Enum FormModeEnum
@@ -1848,6 +1864,7 @@ Public Class TortenixCoreEnums
         None = ViewModeEnum.ViewMode
         Editing = ViewModeEnum.EditMode
         View = ViewModeEnum.ViewMode
+        NewMode = ViewModeEnum.AddMode
     End Enum
 
     Public Enum ModelModificationModeEnum
@@ -2099,6 +2116,12 @@ Public Class TortenixCoreEnums
         NewRecord = ViewModeEnum.AddMode
     End Enum
 
+    Public Enum TortenixViewModeEnum
+        View = ViewModeEnum.ViewMode
+        Insert = ViewModeEnum.AddMode
+        Edit = ViewModeEnum.EditMode
+    End Enum
+
     Public Enum TransactionTypesEnum
         Invoice = 0
         InvoiceLine = 1
@@ -2214,6 +2237,9 @@ Public Class TortenixCoreEnums
         Details = ViewModeEnum.ViewMode
         [Edit] = ViewModeEnum.EditMode
         Update = ViewModeEnum.EditMode
+        Add = ViewModeEnum.AddMode
+        Modify = ViewModeEnum.EditMode
+        View = ViewModeEnum.ViewMode
     End Enum
 
     Public Enum ViewModes
@@ -2268,6 +2294,9 @@ Public Class TortenixCoreEnums
         Add = ViewModeEnum.AddMode
         [Delete] = ViewModeEnum.DeleteMode
         Clone = ViewModeEnum.AddMode
+        SelectorMode = ViewModeEnum.ViewMode
+        Basic = ViewModeEnum.ViewMode
+        Modify = ViewModeEnum.EditMode
     End Enum
 
     Public Enum ViewModesEnum
@@ -2311,6 +2340,12 @@ Public Class TortenixCoreEnums
         ViewOnly = ViewModeEnum.ViewMode
     End Enum
 
+    Public Enum VSViewMode
+        Append = ViewModeEnum.AddMode
+        Edit = ViewModeEnum.EditMode
+        View = ViewModeEnum.ViewMode
+    End Enum
+
     Public Enum VSViewModeEnum
         Input = ViewModeEnum.EditMode
         Search = ViewModeEnum.SearchMode
@@ -2346,6 +2381,8 @@ Public Class TortenixCoreEnums
         DetailView = ViewModeEnum.ViewMode
         Inquire = ViewModeEnum.ViewMode
         FullDetails = ViewModeEnum.ViewMode
+        Creation = ViewModeEnum.AddMode
+        Editing = ViewModeEnum.EditMode
     End Enum
 
     Public Enum XperiosViewModeEnum

@@ -39,6 +39,16 @@ Public Class CommunicationInfo
 
         TeacherInvite = 100016
 
+        ' Reasons for the withdrawal emails of the club categories (ServiceTypeCategoryEnum 114 to
+        ' 120), numbered above the ones in use.
+        AfterSchool = 100101
+        DayNursery = 100102
+        Holidays = 100103
+        InstrumentTuition = 100104
+        SportsCoaching = 100105
+        WrapAround = 100106
+        PerformingArts = 100107
+
     End Enum
 
     Public Property LinkType As CommunicationLinkTypeEnum = CommunicationLinkTypeEnum.None

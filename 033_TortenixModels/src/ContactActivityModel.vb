@@ -38,6 +38,9 @@ Partial Public Class ContactActivityModel
         TextReceived = 7
         LetterSent = 8
         LetterReceived = 9
+        ' The task entry has the number the current program gives it.
+        Task = 10
+        PhoneCallMade = PhoneCall
     End Enum
     ''' <summary>
     ''' Single-recipient form: no carbon or blind copies.

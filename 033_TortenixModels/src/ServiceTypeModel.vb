@@ -93,6 +93,47 @@ Public Class ServiceTypeModel
         ExamsSessions = 7
         PupilTuition = 8
         Study = 9
+        ' The names V5's view models use for the categories above.
+        Tuition = CentreDirectTuition
+        Pupil1to1Tuition = PupilTuition
+        [Event] = Events
+        Event_ = Events
+        Membership = GroupMembership
+        GroupMember = GroupMembership
+        GroupCategory = GroupMembership
+        Group = GroupMembership
+        Course = GroupMembership
+        Audition = Auditions
+        AuditionApplicant = Auditions
+        Hire = ResourceHire
+        Hires = ResourceHire
+        Exam = ExamsSessions
+        IExams = ExamsSessions
+        ExamSession = ExamsSessions
+        ExamSessionApplication = ExamsSessions
+        StudyMember = Study
+        ' Categories that V5's activity, debtor and finance screens test for and that no service
+        ' type of this program is given; each has a number of its own above the ones in use.
+        EAL = 101
+        Venue = 102
+        LicenceFee = 103
+        Transportation = 104
+        LocalMembership = 105
+        NationalRegisterMembership = 106
+        ClassLesson = 107
+        HomeTutoring = 108
+        OutOfHoursClub = 109
+        OutOfHoursPractical = 110
+        PGCourse = 111
+        SoftOption = 112
+        Bespoke = 113
+        AfterSchoolClub = 114
+        DayNursery = 115
+        Holidays = 116
+        Music = 117
+        Sport = 118
+        WrapAround = 119
+        Performance = 120
     End Enum
 
     Public Overrides ReadOnly Property RecordTypeDsc As String

@@ -86,28 +86,28 @@ Public Class AddPupilToActivityViewModel
     Public ReadOnly Property ShowAuditionGrid As Boolean
         Get
             If ServiceType_ServiceTypeLK Is Nothing Then Return False
-            Return ServiceType_ServiceTypeLK.ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryValueEnum.Audition
+            Return ServiceType_ServiceTypeLK.ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Audition
         End Get
     End Property
 
     Public ReadOnly Property ShowEventGrid As Boolean
         Get
             If ServiceType_ServiceTypeLK Is Nothing Then Return False
-            Return ServiceType_ServiceTypeLK.ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryValueEnum.Events
+            Return ServiceType_ServiceTypeLK.ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Events
         End Get
     End Property
 
     Public ReadOnly Property ShowExamSessionGrid As Boolean
         Get
             If ServiceType_ServiceTypeLK Is Nothing Then Return False
-            Return ServiceType_ServiceTypeLK.ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryValueEnum.ExamSession
+            Return ServiceType_ServiceTypeLK.ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.ExamSession
         End Get
     End Property
 
     Public ReadOnly Property ShowStudyGrid As Boolean
         Get
             If ServiceType_ServiceTypeLK Is Nothing Then Return False
-            Return ServiceType_ServiceTypeLK.ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryValueEnum.Study
+            Return ServiceType_ServiceTypeLK.ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Study
         End Get
     End Property
 
@@ -119,10 +119,10 @@ Public Class AddPupilToActivityViewModel
             ' every read.
             If ServiceTypeLK IsNot Nothing Then
                 Return (From x In ServiceTypeLK
-                        Where x.Archive = False And x.ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryValueEnum.Audition Or
-                        x.ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryValueEnum.Events Or
-                        x.ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryValueEnum.ExamSession Or
-                        x.ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryValueEnum.Study
+                        Where x.Archive = False And x.ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Audition Or
+                        x.ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Events Or
+                        x.ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.ExamSession Or
+                        x.ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Study
                         ).ToList
             Else
                 Return Nothing
@@ -140,13 +140,13 @@ Public Class AddPupilToActivityViewModel
                 ' Only the Study category loads anything. Choosing any other category leaves
                 ' LKStudyViewModelCollection as it was.
                 Select Case value.ServiceTypeCategory
-                    Case ServiceTypeModel.ServiceTypeCategoryValueEnum.Audition
-                    Case ServiceTypeModel.ServiceTypeCategoryValueEnum.Events
-                    Case ServiceTypeModel.ServiceTypeCategoryValueEnum.ExamSession
-                    Case ServiceTypeModel.ServiceTypeCategoryValueEnum.Study
+                    Case ServiceTypeModel.ServiceTypeCategoryEnum.Audition
+                    Case ServiceTypeModel.ServiceTypeCategoryEnum.Events
+                    Case ServiceTypeModel.ServiceTypeCategoryEnum.ExamSession
+                    Case ServiceTypeModel.ServiceTypeCategoryEnum.Study
                         LoadAvailableStudies()
-                    Case ServiceTypeModel.ServiceTypeCategoryValueEnum.LicenceFee
-                    Case ServiceTypeModel.ServiceTypeCategoryValueEnum.Transportation
+                    Case ServiceTypeModel.ServiceTypeCategoryEnum.LicenceFee
+                    Case ServiceTypeModel.ServiceTypeCategoryEnum.Transportation
                 End Select
                 RaisePropertyChanged("ServiceType_ServiceTypeLK")
                 ' The Show* flags derive from this property, so they are raised with it.
@@ -163,19 +163,19 @@ Public Class AddPupilToActivityViewModel
         Get
             If ServiceType_ServiceTypeLK Is Nothing Then Return ""
             Select Case ServiceType_ServiceTypeLK.ServiceTypeCategory
-                Case ServiceTypeModel.ServiceTypeCategoryValueEnum.Audition
+                Case ServiceTypeModel.ServiceTypeCategoryEnum.Audition
                     Return ""
-                Case ServiceTypeModel.ServiceTypeCategoryValueEnum.Events
+                Case ServiceTypeModel.ServiceTypeCategoryEnum.Events
                     Return ""
-                Case ServiceTypeModel.ServiceTypeCategoryValueEnum.ExamSession
+                Case ServiceTypeModel.ServiceTypeCategoryEnum.ExamSession
                     Return ""
-                Case ServiceTypeModel.ServiceTypeCategoryValueEnum.Study
+                Case ServiceTypeModel.ServiceTypeCategoryEnum.Study
                     ' Reads the current study. The study collection's CurrentLKModel handler
                     ' re-raises ActivityDsc so this stays current.
                     Return LKStudyViewModelCollection.CurrentLKModel.DisplayName
-                Case ServiceTypeModel.ServiceTypeCategoryValueEnum.LicenceFee
+                Case ServiceTypeModel.ServiceTypeCategoryEnum.LicenceFee
                     Return ""
-                Case ServiceTypeModel.ServiceTypeCategoryValueEnum.Transportation
+                Case ServiceTypeModel.ServiceTypeCategoryEnum.Transportation
                     Return ""
             End Select
             Return ""

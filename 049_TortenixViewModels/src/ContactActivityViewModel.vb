@@ -430,7 +430,7 @@ Partial Public Class ContactActivityViewModel
     End Property
 
     <VSEditor("tblContactActivity", NameOf(ScheduledTime))>
-    Public Property ScheduledTime As [Date]?
+    Public Property ScheduledTime As Date?
         Get
             If Bootstrapper.isDesignMode Then
                 Return "01-Jan-2000"
@@ -439,13 +439,13 @@ Partial Public Class ContactActivityViewModel
                 If ItemModel IsNot Nothing Then
                     Return ItemModel.ScheduledTime
                 ElseIf LKContactActivityViewModel IsNot Nothing Then
-                    Return LKContactActivityViewModel.GetValue(Of [Date]?)(NameOf(ScheduledTime))
+                    Return LKContactActivityViewModel.GetValue(Of Date?)(NameOf(ScheduledTime))
                 Else
                     Return Nothing
                 End If
             End If
         End Get
-        Set(value As [Date]?)
+        Set(value As Date?)
             Dim oldValue = ItemModel.ScheduledTime
             If ChangePropertyValue(ItemModel.ScheduledTime, value, NameOf(ScheduledTime)) Then
                 RaisePropertyChanged(NameOf(ScheduledTime))
@@ -555,7 +555,7 @@ Partial Public Class ContactActivityViewModel
     End Property
 
     <VSEditor("tblContactActivity", NameOf(Completed))>
-    Public Property Completed As [Date]?
+    Public Property Completed As Date?
         Get
             If Bootstrapper.isDesignMode Then
                 Return "01-Jan-2000"
@@ -564,13 +564,13 @@ Partial Public Class ContactActivityViewModel
                 If ItemModel IsNot Nothing Then
                     Return ItemModel.Completed
                 ElseIf LKContactActivityViewModel IsNot Nothing Then
-                    Return LKContactActivityViewModel.GetValue(Of [Date]?)(NameOf(Completed))
+                    Return LKContactActivityViewModel.GetValue(Of Date?)(NameOf(Completed))
                 Else
                     Return Nothing
                 End If
             End If
         End Get
-        Set(value As [Date]?)
+        Set(value As Date?)
             Dim oldValue = ItemModel.Completed
             If ChangePropertyValue(ItemModel.Completed, value, NameOf(Completed)) Then
                 RaisePropertyChanged(NameOf(Completed))

@@ -1536,7 +1536,7 @@ Public Class ContactConsentViewModel
   ReadOnly Property ContactID_ContactCategory As Integer
     Get
       ' Design mode shows a fixed sample category so the designer has a value to display.
-      If Bootstrapper.isDesignMode = True Then Return TortenixCoreEnums.ContactCategoryEnum.Contact
+      If Bootstrapper.isDesignMode = True Then Return TortenixEnums.ContactCategoryEnum.Contact
       Dim LKContactViewModel As LKContactViewModel = ContactID_ContactLK
       If LKContactViewModel Is Nothing Then Return Nothing
       Return LKContactViewModel.ContactCategory
@@ -1562,7 +1562,7 @@ Public Class ContactConsentViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.VisibleNotNull
           If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.List Then
             ' A contact category of None counts as empty for VisibleNotNull.
-            If ContactID_ContactCategory = TortenixCoreEnums.ContactCategoryEnum.None Then Return False
+            If ContactID_ContactCategory = TortenixEnums.ContactCategoryEnum.None Then Return False
             Return True
           End If
           Return True
@@ -2256,7 +2256,7 @@ Public Class ContactConsentViewModel
   <VSEditor("tblConsentQuestion", "ContactCategory")> _
   ReadOnly Property ConsentQuestion_ContactCategory As Integer
     Get
-      If Bootstrapper.isDesignMode = True Then Return TortenixCoreEnums.ContactCategoryEnum.Contact
+      If Bootstrapper.isDesignMode = True Then Return TortenixEnums.ContactCategoryEnum.Contact
       Dim LKConsentQuestionViewModel As LKConsentQuestionViewModel = ConsentQuestion_ConsentQuestionLK
       ' With no question row, Nothing becomes the Integer default, which is compared with None
       ' when deciding list visibility.
@@ -2283,7 +2283,7 @@ Public Class ContactConsentViewModel
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.VisibleNotNull
           If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.List Then
-            If ConsentQuestion_ContactCategory = TortenixCoreEnums.ContactCategoryEnum.None Then Return False
+            If ConsentQuestion_ContactCategory = TortenixEnums.ContactCategoryEnum.None Then Return False
             Return True
           End If
           Return True
@@ -2516,7 +2516,7 @@ Public Class ContactConsentViewModel
       ' Only Pupil questions get their own icon. Teacher and every other category use the Contact
       ' icon.
       Select Case ConsentQuestion_ContactCategory
-        Case TortenixCoreEnums.ContactCategoryEnum.Pupil
+        Case TortenixEnums.ContactCategoryEnum.Pupil
           Return "Pupil"
         Case Else
           Return "Contact"
@@ -2528,9 +2528,9 @@ Public Class ContactConsentViewModel
     Get
       ' Categories other than Pupil and Teacher fall back to the general-contact tooltip.
       Select Case ConsentQuestion_ContactCategory
-        Case TortenixCoreEnums.ContactCategoryEnum.Pupil
+        Case TortenixEnums.ContactCategoryEnum.Pupil
           Return "Question relative to this contacts role of a Pupil"
-        Case TortenixCoreEnums.ContactCategoryEnum.Teacher
+        Case TortenixEnums.ContactCategoryEnum.Teacher
           Return "Question relative to this contacts role of a Teacher"
         Case Else
           Return "Question relative to being a general contact"

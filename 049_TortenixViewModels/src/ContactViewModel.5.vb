@@ -236,7 +236,7 @@ Partial Public Class ContactViewModel
     ''' The base handler runs first, then the new mode is pushed to each loaded role record so its
     ''' fields follow the card. Roles that are Nothing are skipped and keep no mode.
     ''' </summary>
-    Protected Friend Overrides Sub ViewModeChanged()
+    Public Overrides Sub ViewModeChanged()
 
         MyBase.ViewModeChanged()
 

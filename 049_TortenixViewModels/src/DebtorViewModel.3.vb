@@ -387,7 +387,7 @@ Partial Public Class DebtorViewModel
 		Return ShowTool
 	End Function
 
-	Protected Friend Overrides Sub ViewModeChanged()
+	Public Overrides Sub ViewModeChanged()
 		MyBase.ViewModeChanged()
 		' Ledger tab visibility depends on the view mode, and toolbar rules depend on the selected
 		' tab. Returning to the first tab keeps the selection off a tab that may now be hidden.

@@ -29,7 +29,7 @@ Partial Public Class DebtorViewModel
 				' The category of the selected activity decides which view model type it is
 				' read as, so each case assumes the current item really is that type.
 				Select Case PupilActivityViewModelCollection.CurrentListViewModel.ActivityServiceTypeCategory
-					Case ServiceTypeModel.ServiceTypeCategoryEnum.ExamSession
+					Case ServiceTypeModel.ServiceTypeCategoryEnum.Audition
 						' This is a narrowing conversion, so an item of any other type throws
 						' InvalidCastException here.
 						Dim activity As AuditionApplicantViewModel = PupilActivityViewModelCollection.CurrentListViewModel

@@ -246,7 +246,7 @@ Partial Public Class DiaryViewModel
             Return RegisterKey_RegisterKeyLK?.DisplayName
         End Get
     End Property
-    <VSEditor(NameOf(tblRegisterKey), NameOf(tblRegisterKey.RegisterKeyDsc), MaxLength:=50)>
+    <VSEditor("tblRegisterKey", "RegisterKeyDsc", MaxLength:=50)>
     Public ReadOnly Property RegisterKey_RegisterKeyDsc As String
         Get
             If Bootstrapper.isDesignMode Then Return "(RegisterKeyDsc Value)"
@@ -290,7 +290,7 @@ Partial Public Class DiaryViewModel
             End Select
         End Get
     End Property
-    <VSEditor(NameOf(tblRegisterKey), NameOf(tblRegisterKey.RegisterKeyChar), MaxLength:=10)>
+    <VSEditor("tblRegisterKey", "RegisterKeyChar", MaxLength:=10)>
     Public ReadOnly Property RegisterKey_RegisterKeyChar As String
         Get
             If Bootstrapper.isDesignMode Then Return "(RegisterKeyChar Value)"
@@ -333,7 +333,7 @@ Partial Public Class DiaryViewModel
             End Select
         End Get
     End Property
-    <VSEditor(NameOf(tblRegisterKey), NameOf(tblRegisterKey.Present))>
+    <VSEditor("tblRegisterKey", "Present")>
     Public ReadOnly Property RegisterKey_Present As Boolean
         Get
             If Bootstrapper.isDesignMode Then Return False
@@ -371,7 +371,7 @@ Partial Public Class DiaryViewModel
             End Select
         End Get
     End Property
-    <VSEditor(NameOf(tblRegisterKey), NameOf(tblRegisterKey.Chargeable))>
+    <VSEditor("tblRegisterKey", "Chargeable")>
     Public ReadOnly Property RegisterKey_Chargeable As Boolean
         Get
             If Bootstrapper.isDesignMode Then Return False
@@ -409,7 +409,7 @@ Partial Public Class DiaryViewModel
             End Select
         End Get
     End Property
-    <VSEditor(NameOf(tblRegisterKey), NameOf(tblRegisterKey.Colour), MaxLength:=20)>
+    <VSEditor("tblRegisterKey", "Colour", MaxLength:=20)>
     Public ReadOnly Property RegisterKey_Colour As String
         Get
             If Bootstrapper.isDesignMode Then Return "(Colour Value)"
@@ -452,7 +452,7 @@ Partial Public Class DiaryViewModel
             End Select
         End Get
     End Property
-    <VSEditor(NameOf(tblRegisterKey), NameOf(tblRegisterKey.Archive))>
+    <VSEditor("tblRegisterKey", "Archive")>
     Public ReadOnly Property RegisterKey_Archive As Boolean
         Get
             If Bootstrapper.isDesignMode Then Return False
@@ -490,7 +490,7 @@ Partial Public Class DiaryViewModel
             End Select
         End Get
     End Property
-    <VSEditor(NameOf(tblRegisterKey), NameOf(tblRegisterKey.ColourHex), MaxLength:=7)>
+    <VSEditor("tblRegisterKey", "ColourHex", MaxLength:=7)>
     Public ReadOnly Property RegisterKey_ColourHex As String
         Get
             If Bootstrapper.isDesignMode Then Return "(ColourHex Value)"

@@ -808,7 +808,7 @@ Partial Public Class EventViewModel
         EventDelegateViewModelCollection = LEventDelegateViewModelCollection
     End Sub
 
-    Protected Friend Overrides Sub ViewModeChanged()
+    Public Overrides Sub ViewModeChanged()
 
         ' Passes the card's view mode on to the delegate grid so both change between view and
         ' edit together. Before InitialiseViewModel has run there is no collection, and the

@@ -24,7 +24,7 @@ Public Class ExamSessionSubjectViewModel
       Return m_ParentCollection
     End Get
     Set(ByVal value As ExamSessionSubjectViewModelCollection)
-      If MyBase.ChangePropertyValue(Of ExamSessionSubjectViewModelCollection)(m_ParentCollection, value, vbStringEmpty) = True Then
+      If MyBase.ChangePropertyValue(Of ExamSessionSubjectViewModelCollection)(m_ParentCollection, value, String.Empty) = True Then
         RaisePropertyChanged(NameOf(ParentCollection))
         MyBase.ParentListCollection = value
       End If
@@ -113,7 +113,7 @@ Public Class ExamSessionSubjectViewModel
       Get
         Dim result As String = MyBase.UserDefinedToolTip(NameOf(ExamSessionSubject))
         ' Text from UserDefinedToolTip wins. An empty result falls back to the fixed prompt.
-        If result = vbStringEmpty Then result = "Enter ExamSessionSubject"
+        If result = String.Empty Then result = "Enter ExamSessionSubject"
         Return result
       End Get
     End Property
@@ -168,7 +168,7 @@ Public Class ExamSessionSubjectViewModel
     Public ReadOnly Property ExamSession_ToolTip() As String
       Get
         Dim result As String = MyBase.UserDefinedToolTip(NameOf(ExamSession))
-        If result = vbStringEmpty Then result = "Enter ExamSession"
+        If result = String.Empty Then result = "Enter ExamSession"
         Return result
       End Get
     End Property
@@ -223,7 +223,7 @@ Public Class ExamSessionSubjectViewModel
     Public ReadOnly Property Subject_ToolTip() As String
       Get
         Dim result As String = MyBase.UserDefinedToolTip(NameOf(Subject))
-        If result = vbStringEmpty Then result = "Enter Subject"
+        If result = String.Empty Then result = "Enter Subject"
         Return result
       End Get
     End Property
@@ -366,7 +366,7 @@ Public Class ExamSessionSubjectViewModel
     Set(value As List(Of LKExamSessionViewModel))
       ' ChangePropertyValue gets no property name here. The ExamSession notification makes
       ' bindings on the selected value resolve again against the new list.
-      If Me.ChangePropertyValue(Of List(Of LKExamSessionViewModel))(m_ExamSessionLK, value, vbStringEmpty) = True Then
+      If Me.ChangePropertyValue(Of List(Of LKExamSessionViewModel))(m_ExamSessionLK, value, String.Empty) = True Then
         RaisePropertyChanged(NameOf(ExamSession))
       End If
     End Set
@@ -408,7 +408,7 @@ Public Class ExamSessionSubjectViewModel
       Return m_SubjectLK
     End Get
     Set(value As List(Of LKSubjectViewModel))
-      If Me.ChangePropertyValue(Of List(Of LKSubjectViewModel))(m_SubjectLK, value, vbStringEmpty) = True Then
+      If Me.ChangePropertyValue(Of List(Of LKSubjectViewModel))(m_SubjectLK, value, String.Empty) = True Then
         RaisePropertyChanged(NameOf(Subject))
       End If
     End Set

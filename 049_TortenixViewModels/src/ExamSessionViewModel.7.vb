@@ -778,7 +778,7 @@ Partial Public Class ExamSessionViewModel
 
 #End Region
 
-  Protected Friend Overrides Sub ViewModeChanged()
+  Public Overrides Sub ViewModeChanged()
     ' This keeps the applicant grid in the same edit or read-only mode as the card.
     If ExamSessionApplicantViewModelCollection IsNot Nothing Then
       ExamSessionApplicantViewModelCollection.ViewMode = ViewMode

@@ -159,6 +159,8 @@ Partial Public Class FinanceManager
     ''' step's reply is returned, so earlier failures do not show in the result. A null invoice
     ''' gives an empty reply.
     ''' </summary>
+    Private ServerReplyContext As Tortenix.Xperios.Core.ServerReplyContext
+
     Private Async Function LoadDLInvoiceDetail(DLInvoiceViewModel As DLInvoiceViewModel) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         Me.ServerReplyContext = New Tortenix.Xperios.Core.ServerReplyContext
 

@@ -495,7 +495,7 @@ Public Overrides Function UserGetLabelDsc(PropertyName As String, ByRef Formatte
 End Function
 
 
-Protected Friend Overrides Sub ViewModeChanged()
+Public Overrides Sub ViewModeChanged()
 
     If GroupMemberViewModelCollection Is Nothing = False Then
         ' Keeps the member list's edit or view state in step with the group card.

@@ -320,7 +320,7 @@ Partial Public Class PupilViewModel
         RaisePropertyChanged("PupilConsentDetails_Visible")
     End Sub
 
-    Protected Friend Overrides Sub ViewModeChanged()
+    Public Overrides Sub ViewModeChanged()
         'update vm collections to match current viewmode
         If Not AuditionApplicantViewModelCollection Is Nothing Then AuditionApplicantViewModelCollection.ViewMode = ViewMode
         ' Raised so bindings read DOB_IsChecked again after the view mode changes.

@@ -150,11 +150,11 @@ Partial Public Class PupilViewModel
             'Adding the pupil to a Study can happen in one of two scenarios, depending on the Setting for the Study
             Select Case pvm.ServiceType_ServiceTypeLK.ServiceTypeCategory
                 ' These categories take no action here.
-                Case ServiceTypeLKModel.ServiceTypeCategoryEnum.EAL,
-                     ServiceTypeLKModel.ServiceTypeCategoryEnum.Audition,
-                     ServiceTypeLKModel.ServiceTypeCategoryEnum.Venue
+                Case ServiceTypeModel.ServiceTypeCategoryEnum.EAL,
+                     ServiceTypeModel.ServiceTypeCategoryEnum.Audition,
+                     ServiceTypeModel.ServiceTypeCategoryEnum.Venue
 
-                Case ServiceTypeLKModel.ServiceTypeCategoryEnum.Study
+                Case ServiceTypeModel.ServiceTypeCategoryEnum.Study
 
                     Dim vatp As New Tortenix.DataProxy.VATCodeProxy
                     ' Single quotes are doubled so the VAT code stays inside the quoted filter

@@ -119,7 +119,7 @@ Partial Public Class ResourceViewModel
     End Set
   End Property
 
-  Protected Friend Overrides Sub ViewModeChanged()
+  Public Overrides Sub ViewModeChanged()
     ' The child hire assignments follow this card's view mode whenever they are loaded.
     If Me.HireAssignmentViewModelCollection IsNot Nothing Then
       HireAssignmentViewModelCollection.ViewMode = ViewMode

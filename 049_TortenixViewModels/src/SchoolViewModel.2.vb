@@ -554,4 +554,22 @@ Partial Public Class SchoolViewModel
 
     Private ScheduleLoaded As Boolean = False
     Private ApplicationLinesLoaded As Boolean = False
+
+    Public ReadOnly Property ContactCategory As TortenixEnums.ContactCategoryEnum Implements IContactTypeViewModel.ContactCategory
+        Get
+            Return TortenixEnums.ContactCategoryEnum.ContactCategorySchool
+        End Get
+    End Property
+
+    Public ReadOnly Property IsOnScheduleView As Object Implements IScheduleParentViewModel.IsOnScheduleView
+        Get
+            Return SelectedTabIndex = TabIndexEnum.tabSchedule
+        End Get
+    End Property
+
+    Public ReadOnly Property IsOnDiaryView As Object Implements IScheduleParentViewModel.IsOnDiaryView
+        Get
+            Return SelectedTabIndex = TabIndexEnum.tabDiary
+        End Get
+    End Property
 End Class

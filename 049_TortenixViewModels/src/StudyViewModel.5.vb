@@ -81,7 +81,7 @@ Partial Public Class StudyViewModel
     Public Overrides Sub AfterGetItem()
     End Sub
 
-    Protected Friend Overrides Sub ViewModeChanged()
+    Public Overrides Sub ViewModeChanged()
         ' The collection stays Nothing until InitialiseViewModel has run. Without this guard, a
         ' view-mode change before that point would throw.
         If StudyMemberViewModelCollection IsNot Nothing Then StudyMemberViewModelCollection.ViewMode = Me.ViewMode

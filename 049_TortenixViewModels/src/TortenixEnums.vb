@@ -38,6 +38,20 @@ Public Class TortenixEnums
         ContactCategoryNTD = 4096 '- Non trade debtor contact category
         ContactCategoryNTC = 8192 '- Non trade creditors
         ContactCategoryRepairer = 16384
+        ' The short names that the contact screens and lookups use.
+        Contact = ContactCategoryContact
+        None = ContactCategoryContact
+        User = ContactCategoryUser
+        Debtor = ContactCategoryDebtor
+        Creditor = ContactCategoryCreditor
+        School = ContactCategorySchool
+        Centre = ContactCategoryCentre
+        TestCentre = ContactCategoryCentre
+        Teacher = ContactCategoryTeacher
+        Booker = ContactCategoryBooker
+        Prospect = ContactCategoryProspect
+        Pupil = ContactCategoryPupil
+        Repairer = ContactCategoryRepairer
 
     End Enum
 
@@ -90,6 +104,29 @@ Public Class TortenixEnums
         DebtorLedgerAdjustment = 120
         DebtorLedgerReceipt = 520
         DebtorLedgerRefund = 560
+        ' The names the invoice card and finance manager use; Payment is the receipt a payment
+        ' posts to the ledger.
+        enumDebtorInvoice = DebtorLedgerInvoice
+        enumDebtorAdjustment = DebtorLedgerAdjustment
+        enumDebtorReceipt = DebtorLedgerReceipt
+        enumDebtorRefund = DebtorLedgerRefund
+        Payment = DebtorLedgerReceipt
+    End Enum
+
+    ''' <summary>
+    ''' A resource's ResourceStatus: 0 to 2 are its states, 3 to 8 the kinds of hire and loan it is
+    ''' out on (the numbers LKResourceViewModel formats and the instrument import writes).
+    ''' </summary>
+    Public Enum ResourceStatusEnum
+        Available = 0
+        InRepair = 1
+        Disposed = 2
+        PupilHire = 3
+        PupilHireThruSchool = 4
+        SchoolIssue = 5
+        CentreLoan = 6
+        GroupLoan = 7
+        TeacherLoan = 8
     End Enum
 
     Public Enum SourceTypeEnum

@@ -10,7 +10,7 @@ Partial Public Class TuitionApplicantViewModel
  ''' has a value, a caption and a visibility property. The hooks are keyed by the property name
  ''' written as a string, and a rename does not update that string.
  ''' </summary>
- <VSEditor("tblTeacher", "BOPAExpires")> Public ReadOnly Property [TeacherID_BOPAExpires] As [Date]?
+ <VSEditor("tblTeacher", "BOPAExpires")> Public ReadOnly Property [TeacherID_BOPAExpires] As Date?
   Get
    ' Design mode returns a fixed date before TeacherID_TeacherLK is read, so no teacher is looked
    ' up in the designer.
