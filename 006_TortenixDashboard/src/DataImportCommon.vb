@@ -120,10 +120,10 @@ Public Class DataImportCommon
 		Select Case m_ImportType
 			Case ImportType.Group
 				cellCount = 1
-				If ParameterEducation.GetParameterEducation(m_ConnectionKey).UseArea = True Then cellCount = cellCount + 1
-				If ParameterEducation.GetParameterEducation(m_ConnectionKey).UseDepartment = True Then cellCount = cellCount + 1
-				If ParameterEducation.GetParameterEducation(m_ConnectionKey).UseFunding = True Then cellCount = cellCount + 1
-				If ParameterEducation.GetParameterEducation(m_ConnectionKey).UseGenres = True Then cellCount = cellCount + 1
+				If ParameterEducation.tblParameterEducation(m_ConnectionKey).UseArea = True Then cellCount = cellCount + 1
+				If ParameterEducation.tblParameterEducation(m_ConnectionKey).UseDepartment = True Then cellCount = cellCount + 1
+				If ParameterEducation.tblParameterEducation(m_ConnectionKey).UseFunding = True Then cellCount = cellCount + 1
+				If ParameterEducation.tblParameterEducation(m_ConnectionKey).UseGenres = True Then cellCount = cellCount + 1
 
 
 			Case ImportType.PayerOnly
@@ -1359,11 +1359,11 @@ Public Class DataImportCommon
 					lookupList = tblRelationshipType.RelationshipTypeLookup(False, True)
 				End Using
 				For Each objlookup In lookupList
-					If m_HRelationshipType.ContainsKey(objlookup.RelationshipTypeDsc.ToString.ToLower) Then
-						ValidationResult.InvalidData.Add(String.Format("Error: There are two or more Relationship Types named {0} in the database. Please ensure all Relationship Types names are unique", objlookup.RelationshipTypeDsc.ToString))
+					If m_HRelationshipType.ContainsKey(objlookup.RecordDsc.ToString.ToLower) Then
+						ValidationResult.InvalidData.Add(String.Format("Error: There are two or more Relationship Types named {0} in the database. Please ensure all Relationship Types names are unique", objlookup.RecordDsc.ToString))
 						ValidationResult.Valid = False
 					Else
-						m_HRelationshipType.Add(objlookup.RelationshipTypeDsc.ToString.ToLower, objlookup.ID)
+						m_HRelationshipType.Add(objlookup.RecordDsc.ToString.ToLower, objlookup.ID)
 					End If
 				Next objlookup
 
@@ -1438,11 +1438,11 @@ Public Class DataImportCommon
 					lookupList = tblGenre.GenreLookup(False)
 				End Using
 				For Each objlookup In lookupList
-					If m_HGenre.ContainsKey(objlookup.GenreDsc.ToString.ToLower) Then
-						ValidationResult.InvalidData.Add(String.Format("Error: There are two or more Genres named {0} in the database. Please ensure all Genre names are unique", objlookup.GenreDsc.ToString))
+					If m_HGenre.ContainsKey(objlookup.RecordDsc.ToString.ToLower) Then
+						ValidationResult.InvalidData.Add(String.Format("Error: There are two or more Genres named {0} in the database. Please ensure all Genre names are unique", objlookup.RecordDsc.ToString))
 						ValidationResult.Valid = False
 					Else
-						m_HGenre.Add(objlookup.GenreDsc.ToString.ToLower, objlookup.ID)
+						m_HGenre.Add(objlookup.RecordDsc.ToString.ToLower, objlookup.ID)
 					End If
 				Next
 

@@ -195,7 +195,7 @@ Public Class DataImportDebtors
             Else
                 ' When the row has no account number, the finance default is used, or "0" if none
                 ' is set.
-                Dim paramFinance = ParameterFinance.GetParameterFinance(m_ConnectionKey)
+                Dim paramFinance = ParameterFinance.tblParameterFinance(m_ConnectionKey)
                 Dim AccNo = ""
                 If paramFinance.DefaultDebtorAccountNo IsNot Nothing Then
                     AccNo = paramFinance.DefaultDebtorAccountNo

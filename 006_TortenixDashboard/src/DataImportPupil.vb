@@ -436,7 +436,7 @@ Partial Public Class DataImportPupil
                     For Each eg In EthnicGroups
                         ' The description must match exactly. With no match, EthnicGroup keeps
                         ' whatever setPupilDetails set.
-                        If eg.EthnicGroupDsc = Pupilrow("PupilEthnicGroup") Then
+                        If eg.RecordDsc = Pupilrow("PupilEthnicGroup") Then
                             Pupil.EthnicGroup = eg.ID
                             Exit For
                         End If

@@ -385,7 +385,7 @@ Partial Public Class ExternalSync
     ''' </summary>
     Private ReadOnly Property isSingleBatchProduction As Boolean
         Get
-            Select Case CurrentCustomer.CustomerNo
+            Select Case CoreV4.Common.CurrentCustomer.CustomerNo
                 Case 3
                     Return True
                 Case 17
@@ -428,7 +428,7 @@ Partial Public Class ExternalSync
     ''' </summary>
     Private ReadOnly Property needHeaderFile As Boolean
         Get
-            Select Case CurrentCustomer.CustomerNo
+            Select Case CoreV4.Common.CurrentCustomer.CustomerNo
                 Case 3
                     Return True
                 Case 17

@@ -116,7 +116,7 @@ Partial Friend Class frmConsole
                             ' vertical view style shows a flat list without the group-by area.
                             dgList.DisplayLayout.Bands(0).SortedColumns.Clear()
                             dgList.DisplayLayout.ViewStyleBand = ViewStyleBand.Vertical
-                            PluginDefinition.DisplayLines(CurMenuFunctionKey, CurMenuSubFunctionKey, dgList)
+                            CoreV4.Common.PluginDefinition.DisplayLines(CurMenuFunctionKey, CurMenuSubFunctionKey, dgList)
                             ResumeFormLayout()
                         End If
                     Case "Archive"

@@ -155,6 +155,38 @@ Public Class Pupil
         Return Client.RelationshipTypeLK(ConnectionKey)
     End Function
 
+    ''' <summary>
+    ''' Outside live mode the list comes from the local cache, as the other lookups do. The
+    ''' "(None)" row is added after filtering with Guid.Empty as its ID.
+    ''' </summary>
+    Public Function RelationshipTypeLookup(IncludeArchive As Boolean, IncludeNone As Boolean) As List(Of dtoRelationshipTypeLookup)
+        Dim LookupObj As DataObjectLookupBase(Of dtoRelationshipTypeLookup) = Nothing
+        Dim LookupBase As New LookupBase(Of dtoRelationshipTypeLookup)(ConnectionKey)
+
+        If Not Connector.ConnectorSharedData.isTortenixLive Then
+            LookupObj = LookupBase.GetLookupCache("RelationshipType")
+        End If
+        If LookupObj Is Nothing Then
+            LookupObj = Client.RelationshipTypeLK(ConnectionKey)
+            If Not Connector.ConnectorSharedData.isTortenixLive Then LookupBase.SaveLookupCache(LookupObj)
+        End If
+
+        If Not IncludeArchive Then
+            Call LookupObj.AddFilter("Archive", DataObjectLookupRowBase.FilterOperator.Equals, False)
+        End If
+
+        Dim Result As List(Of dtoRelationshipTypeLookup) = LookupObj.GetFilteredLookupList()
+
+        If IncludeNone Then
+            Dim NoneRow As New dtoRelationshipTypeLookup()
+            NoneRow.ID = Guid.Empty
+            NoneRow.RecordDsc = "(None)"
+            Result.Add(NoneRow)
+        End If
+
+        Return Result
+    End Function
+
     Public Sub UpdatePupilList(UpdateContext As UpdateContext, PupilList As List(Of tblPupil))
         Client.UpdatePupilList(ConnectionKey, UpdateContext, PupilList)
     End Sub

@@ -21,7 +21,7 @@ Public Class frmActivityClassification
 
         ' This call is required by the designer.
         InitializeComponent()
-        DefineCommunicationAndExtractMenuItems("{ActivityClassificationDsc}", "Activity Classifications", PluginDefinition.GetCommunicationInfo("tblActivityClassification"))
+        DefineCommunicationAndExtractMenuItems("{ActivityClassificationDsc}", "Activity Classifications", CoreV4.Common.PluginDefinition.GetCommunicationInfo("tblActivityClassification"))
         ' Add any initialization after the InitializeComponent() call.
         AddHandler Me.txtActivityClassificationDsc.TextChanged, AddressOf FormDataChanged
 

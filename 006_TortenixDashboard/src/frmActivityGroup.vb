@@ -32,7 +32,7 @@ Public Class frmActivityGroup
         ComboLookup.LookupVatCode(cbxVATCode)
         ComboLookup.LookupActivityClassification(cbxActivityClassification)
 
-        Me.DefineCommunicationAndExtractMenuItems("{ActivityGroupDsc}", "Activity Groups", PluginDefinition.GetCommunicationInfo("tblActivityGroup"))
+        Me.DefineCommunicationAndExtractMenuItems("{ActivityGroupDsc}", "Activity Groups", CoreV4.Common.PluginDefinition.GetCommunicationInfo("tblActivityGroup"))
 
         ' Add a security customisation for the Activity Group Analysis Report
         Me.AddPrintMenuItem("PrintActivityAnalysis", "Print Activity Analysis", "Print an Activity Analysis for the currently selected Activity Group", "Print", New frmRecordCardBase.dgetReportParameters(AddressOf getReportParameters), True)

@@ -41,7 +41,7 @@ Public Class frmCRMAccount
         DefineCommunicationAndExtractMenuItems(
                                                "{Name}",
                                                "Contact",
-                                               PluginDefinition.GetCommunicationInfo("tblContact")
+                                               CoreV4.Common.PluginDefinition.GetCommunicationInfo("tblContact")
                                                )
 
 

@@ -111,7 +111,7 @@ Partial Class frmConsole
             If CoreFunctions.IncludeItemWithThisProduct(ProductKey) Then
                 If IncludeItemWithThisSubscription(SubScriptionKey) Then
 
-                    FunctionName = PluginDefinition.FunctionName(FunctionName)
+                    FunctionName = CoreV4.Common.PluginDefinition.FunctionName(FunctionName)
 
                     Dim AccessRights As Integer
                     Using CurUser = New User(ConnectionKey)
@@ -120,7 +120,7 @@ Partial Class frmConsole
 
                     ' Zero access rights or a disabled plugin still records the function below,
                     ' with MenuPermitted False, so later lookups by key find an entry.
-                    If AccessRights <> 0 AndAlso PluginDefinition.IsEnabled(FunctionAssembly) Then
+                    If AccessRights <> 0 AndAlso CoreV4.Common.PluginDefinition.IsEnabled(FunctionAssembly) Then
                         NewToolName = FunctionAssembly
 
                         Try

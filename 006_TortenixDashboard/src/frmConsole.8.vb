@@ -85,7 +85,7 @@ Partial Friend Class frmConsole
         Try
             ' The current grid source is passed to the plugin; any exception it throws becomes a
             ' message instead of closing the console.
-            PluginDefinition.DisplayForms(ReqFunctionKey, "", ID, dspType, dgList.DataSource)
+            CoreV4.Common.PluginDefinition.DisplayForms(ReqFunctionKey, "", ID, dspType, dgList.DataSource)
         Catch ex As Exception
             CoreFunctions.ShowErrorMessage("Form not implemented yet or unexpected error " & ex.Message, "Display Form")
         End Try
@@ -154,7 +154,7 @@ Partial Friend Class frmConsole
             ' The handler is detached while SearchLookup fills cboSearch, so filling it does not
             ' run a search; SearchDisplay is then called once.
             RemoveHandler cboSearch.ValueChanged, AddressOf cboSearch_ValueChanged
-            PluginDefinition.SearchLookup(CurMenuFunctionKey, cboSearch)
+            CoreV4.Common.PluginDefinition.SearchLookup(CurMenuFunctionKey, cboSearch)
             AddHandler cboSearch.ValueChanged, AddressOf cboSearch_ValueChanged
 
             SearchDisplay()

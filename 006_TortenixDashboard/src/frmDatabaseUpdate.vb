@@ -229,7 +229,7 @@ Public Class frmDatabaseUpdate
                         ' The loop stops at the first failed version or when no next version
                         ' exists.
                         While (HaveNextVersion = True) AndAlso CurrentDatabaseState <> DatabaseStates.DatabaseUpdateFailed
-                            HaveNextVersion = objDBUpdate.GetNextDatabaseVersion(strUpdatesPath, TrunkUpdateFlag, CurrentCustomer.CustomerNo, dbMajor, dbMinor, dbRevision)
+                            HaveNextVersion = objDBUpdate.GetNextDatabaseVersion(strUpdatesPath, TrunkUpdateFlag, CoreV4.Common.CurrentCustomer.CustomerNo, dbMajor, dbMinor, dbRevision)
                             If HaveNextVersion Then
                                 dbMinor = dbMinor + 1
                                 BackgroundWorker.ReportProgress(0, New DatabaseUpdateMessage(DatabaseUpdateMessage.MessageTypeEnum.Detail, $"Database Updating to Version: 4.{dbMajor}.{dbMinor}.{dbRevision}"))

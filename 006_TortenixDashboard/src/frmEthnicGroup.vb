@@ -22,7 +22,7 @@ Public Class frmEthnicGroup
 
         ' Add any initialization after the InitializeComponent() call.
         DefineCommunicationAndExtractMenuItems("{EthnicGroupDsc}", "Ethnic Groups", _
-                                           PluginDefinition.GetCommunicationInfo("tblEthnicGroup"))
+                                           CoreV4.Common.PluginDefinition.GetCommunicationInfo("tblEthnicGroup"))
 
         ' Hooked after InitializeComponent so that designer setup does not mark the card modified.
         AddHandler txtEthnicGroupDsc.TextChanged, AddressOf FormDataChanged

@@ -21,7 +21,7 @@ Public Class frmExamBoard
         InitializeComponent()
 
         ' Add any initialization after the InitializeComponent() call.
-        DefineCommunicationAndExtractMenuItems("{ExamBoardName}", "Exam Boards", PluginDefinition.GetCommunicationInfo("tblExamBoard"))
+        DefineCommunicationAndExtractMenuItems("{ExamBoardName}", "Exam Boards", CoreV4.Common.PluginDefinition.GetCommunicationInfo("tblExamBoard"))
         ' Hooked after InitializeComponent so that designer setup does not mark the card modified.
         AddHandler txtExamBoardName.TextChanged, AddressOf FormDataChanged
 

@@ -23,7 +23,7 @@ Public Class frmExpense
         ComboLookup.LookupVatCode(cbxVatCode)
 
         DefineCommunicationAndExtractMenuItems("{ExpenseDsc}", "Expenses",
-                                               PluginDefinition.GetCommunicationInfo("tblExpense"))
+                                               CoreV4.Common.PluginDefinition.GetCommunicationInfo("tblExpense"))
 
         ' The handlers are attached after the VAT list is filled, so filling the list does not
         ' mark the card as modified.

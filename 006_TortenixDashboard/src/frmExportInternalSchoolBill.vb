@@ -35,7 +35,7 @@ Public Class frmExportInternalSchoolBill
         End If
 
         ' The customer number is read once here and picks the export layout in StartProcess.
-        m_CustomerNo = CurrentCustomer.CustomerNo
+        m_CustomerNo = CoreV4.Common.CurrentCustomer.CustomerNo
 
         m_UpdateContext = New UpdateContext(CurrenttblUser.UserID, m_FunctionKey)
 

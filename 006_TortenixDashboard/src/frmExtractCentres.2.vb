@@ -206,7 +206,7 @@ Partial Public Class frmExtractCentres
                     Else
                         ' commList(0) requires at least one communication entry for tblCentre. An
                         ' empty list throws here.
-                        Dim commList As List(Of CommunicationInfo) = PluginDefinition.GetCommunicationInfo("tblCentre")
+                        Dim commList As List(Of CommunicationInfo) = CoreV4.Common.PluginDefinition.GetCommunicationInfo("tblCentre")
                         Dim frmWordMerge As New frmWordMailMerge
                         Dim newComm As DashboardCommunicationInfo = New DashboardCommunicationInfo
                         Dim documentList As List(Of String) = newComm.GetMultipleWordDocumentList("Centre")
@@ -234,7 +234,7 @@ Partial Public Class frmExtractCentres
                         CoreFunctions.ShowErrorMessage("There is a problem performing this action", "Open Insight")
                     End If
                 Else
-                    Dim oCommList As List(Of CommunicationInfo) = PluginDefinition.GetCommunicationInfo("tblCentre")
+                    Dim oCommList As List(Of CommunicationInfo) = CoreV4.Common.PluginDefinition.GetCommunicationInfo("tblCentre")
 
                     If frmAnalyse.Display(sSQL, oCommList, outputFormat) = False Then
                         CoreFunctions.ShowErrorMessage("There is a problem performing this action", "Open Insight")

@@ -21,7 +21,7 @@ Public Class frmFaculty
         InitializeComponent()
 
         DefineCommunicationAndExtractMenuItems("{FacultyDsc}", "Faculties",
-                                               PluginDefinition.GetCommunicationInfo("tblFaculty"))
+                                               CoreV4.Common.PluginDefinition.GetCommunicationInfo("tblFaculty"))
 
         AddHandler txtFacultyDsc.TextChanged, AddressOf FormDataChanged
 

@@ -91,7 +91,7 @@ Public Class frmGenre
                     LKView.Add(ActiveLKRow)
                 End If
                 ActiveLKRow.ID = tblGenre.Genre
-                ActiveLKRow.GenreDsc = tblGenre.GenreDsc
+                ActiveLKRow.RecordDsc = tblGenre.GenreDsc
                 ' Stepping forward and back keeps the position but refreshes the edited row.
                 LKbm.Position = LKbm.Position + 1
                 LKbm.Position = LKbm.Position - 1

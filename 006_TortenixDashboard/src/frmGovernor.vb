@@ -57,7 +57,7 @@ Public Class frmGovernor
         ' The placeholders in braces are filled from the governor's contact fields.
         DefineCommunicationAndExtractMenuItems( _
             "{FirstName} {LastName}", "Governors", _
-            PluginDefinition.GetCommunicationInfo("tblGovernor"))
+            CoreV4.Common.PluginDefinition.GetCommunicationInfo("tblGovernor"))
 
         ComboLookup.LookupEthnicGroup(Me.cbxEthnicGroup, False)
         ComboLookup.LookupCommitteeMemberType(Me.cbxCommitteeMemberType)

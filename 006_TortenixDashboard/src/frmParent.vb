@@ -50,7 +50,7 @@ Partial Public Class frmParent
         m_FunctionKey = "Parent"
 
         ' Add any initialization after the InitializeComponent() call.
-        DefineCommunicationAndExtractMenuItems("{Name}", "Parent", PluginDefinition.GetCommunicationInfo("tblParent"))
+        DefineCommunicationAndExtractMenuItems("{Name}", "Parent", CoreV4.Common.PluginDefinition.GetCommunicationInfo("tblParent"))
 
         Dim tabNotes As Infragistics.Win.UltraWinToolbars.RibbonTab = AddRibbonTab("Notes", "Notes", False)
         ' The delegate lets the notes editor show this form's popup menu.

@@ -120,7 +120,7 @@ Public Class frmParentRelationshipType
 
                     'Required for lookup to be synced correctly.
                     dtoRelationshipTypeLookup.ID = tblRelationshipType.RelationshipType
-                    dtoRelationshipTypeLookup.RelationshipTypeDsc = tblRelationshipType.RelationshipTypeDsc
+                    dtoRelationshipTypeLookup.RecordDsc = tblRelationshipType.RelationshipTypeDsc
                     dtoRelationshipTypeLookup.AvailableOnline = tblRelationshipType.AvailableOnline
 
                     ' Stepping the position off and back makes the lookup re-read the current row,

@@ -37,7 +37,7 @@ Public Class frmPrintOverdueLetter
         Using New ParameterFinance(Common.ConnectionKey)
             ' The external debt flag is read once, when the form is built. A change to the setting
             ' only takes effect the next time the form opens.
-            m_UseExternalBadDebt = ParameterFinance.GetParameterFinance(Common.ConnectionKey).UseExternalDebt
+            m_UseExternalBadDebt = ParameterFinance.tblParameterFinance(Common.ConnectionKey).UseExternalDebt
         End Using
         ' External debt mode offers only next-due and reproduce. With the panel hidden,
         ' rdoPayerLetters stays checked, so only payer report names and date lookups are used.

@@ -10,7 +10,7 @@ Public Class frmProductGroup
 
         ' This call is required by the designer.
         InitializeComponent()
-        DefineCommunicationAndExtractMenuItems("{ProductGroupDsc}", "ProductGroups", PluginDefinition.GetCommunicationInfo("tblProductGroup"))
+        DefineCommunicationAndExtractMenuItems("{ProductGroupDsc}", "ProductGroups", CoreV4.Common.PluginDefinition.GetCommunicationInfo("tblProductGroup"))
         ' Add any initialization after the InitializeComponent() call.
         AddHandler txtProductGroupDsc.TextChanged, AddressOf FormDataChanged
         ActiveControl = txtProductGroupDsc

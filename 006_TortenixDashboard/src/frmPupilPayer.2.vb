@@ -46,7 +46,7 @@ Partial Public Class frmPupilPayer
             m_FunctionKey = "PupilPayerIndividual"
             optContactType.Value = "I"
             ' Individuals merge on name parts, while organisations use the single {Name} field.
-            DefineCommunicationAndExtractMenuItems("{Title} {FirstName} {LastName}", "Payers", PluginDefinition.GetCommunicationInfo("tblPupilPayer-Individual"))
+            DefineCommunicationAndExtractMenuItems("{Title} {FirstName} {LastName}", "Payers", CoreV4.Common.PluginDefinition.GetCommunicationInfo("tblPupilPayer-Individual"))
             Text = "Payers - Individual"
             lblDebtorType.Text = "Payer"
             txtOrgContactName.Visible = False
@@ -59,7 +59,7 @@ Partial Public Class frmPupilPayer
         Else
             m_FunctionKey = "PupilPayerOrganisation"
             optContactType.Value = "O"
-            DefineCommunicationAndExtractMenuItems("{Name}", "Organisations", PluginDefinition.GetCommunicationInfo("tblPupilPayer-Organisation"))
+            DefineCommunicationAndExtractMenuItems("{Name}", "Organisations", CoreV4.Common.PluginDefinition.GetCommunicationInfo("tblPupilPayer-Organisation"))
             Text = "Payers - Organisation"
             lblDebtorType.Text = "Organisation"
             txtOrgContactName.Visible = True

@@ -227,7 +227,7 @@ Partial Public Class frmPupilPayer
 
             'DebtorAccountNumber
             Dim blnManualKeyEntry As Boolean
-            Dim tblParameter As tblParameterFinance = ParameterFinance.GetParameterFinance(Common.ConnectionKey)
+            Dim tblParameter As tblParameterFinance = ParameterFinance.tblParameterFinance(Common.ConnectionKey)
             blnManualKeyEntry = tblParameter.ManualDebtorAccountNo
             If blnManualKeyEntry Then
                 If Exists Then

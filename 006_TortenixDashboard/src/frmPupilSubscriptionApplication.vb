@@ -167,7 +167,7 @@ Public Class frmPupilSubscriptionApplication
         Me.chkReceiptRequired.Visible = True
 
         Using New ParameterFinance(CoreV4.Common.ConnectionKey)
-            Me.m_tblParameterFinance = ParameterFinance.GetParameterFinance(CoreV4.Common.ConnectionKey)
+            Me.m_tblParameterFinance = ParameterFinance.tblParameterFinance(CoreV4.Common.ConnectionKey)
         End Using
 
         Call Me.setActivityRate()

@@ -17,7 +17,7 @@ Public Class frmRegisterKey
     Public Sub New()
         InitializeComponent()
 
-        Me.DefineCommunicationAndExtractMenuItems("{RegisterKeyDsc}", "Register Keys", PluginDefinition.GetCommunicationInfo("tblRegisterKey"))
+        Me.DefineCommunicationAndExtractMenuItems("{RegisterKeyDsc}", "Register Keys", CoreV4.Common.PluginDefinition.GetCommunicationInfo("tblRegisterKey"))
 
         'Add control handler 'client changed' routine
         AddHandler txtRegisterKeyDsc.TextChanged, AddressOf Me.FormDataChanged

@@ -24,7 +24,7 @@ Public Class frmRemission
         InitializeComponent()
 
         ' Add any initialization after the InitializeComponent() call.
-        DefineCommunicationAndExtractMenuItems("{RemissionDsc}", "Remissions", PluginDefinition.GetCommunicationInfo("tblRemission"))
+        DefineCommunicationAndExtractMenuItems("{RemissionDsc}", "Remissions", CoreV4.Common.PluginDefinition.GetCommunicationInfo("tblRemission"))
 
         'Add any handlers for change events - sets modified to true
         AddHandlers()

@@ -23,7 +23,7 @@ Public Class frmResourceType
 
         ' Add any initialization after the InitializeComponent() call.
 
-        DefineCommunicationAndExtractMenuItems("{ResourceTypeDsc}", "Resource Types", PluginDefinition.GetCommunicationInfo("tblResourceType"))
+        DefineCommunicationAndExtractMenuItems("{ResourceTypeDsc}", "Resource Types", CoreV4.Common.PluginDefinition.GetCommunicationInfo("tblResourceType"))
 
         Call ComboLookup.LookupResourceGroup(Me.cbxResourceGroup)
 

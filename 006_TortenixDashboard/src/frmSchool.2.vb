@@ -41,7 +41,7 @@ Partial Public Class frmSchool
 
         Try
             ' Set up the communication and extract menu items
-            DefineCommunicationAndExtractMenuItems("{ContactName}", "Schools", PluginDefinition.GetCommunicationInfo("tblSchool"))
+            DefineCommunicationAndExtractMenuItems("{ContactName}", "Schools", CoreV4.Common.PluginDefinition.GetCommunicationInfo("tblSchool"))
 
 
             ' Add any Print Menu Items.....

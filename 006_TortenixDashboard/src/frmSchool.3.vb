@@ -444,7 +444,7 @@ Partial Public Class frmSchool
                     ' reports back only to the click that opened it.
                     AddHandler contactfrm.SchoolContactSave, AddressOf Schoolfrm_PrimaryContactUpdated
 
-                    contactfrm.Display(CoreV4.formDisplayType.Edit, tblSchool.PrimaryContactID, "")
+                    contactfrm.Display(CoreV4.formDisplayType.Edit, tblSchool.PrimaryContactID.Value, "")
                 Else
                     ' The search is told about tblSchool, and its completion callback fills the
                     ' primary slot.
@@ -472,7 +472,7 @@ Partial Public Class frmSchool
                     Dim contactfrm As New frmCRMContact
                     AddHandler contactfrm.SchoolContactSave, AddressOf Schoolfrm_SecondaryContactUpdated
 
-                    contactfrm.Display(CoreV4.formDisplayType.Edit, tblSchool.SecondaryContactID, "")
+                    contactfrm.Display(CoreV4.formDisplayType.Edit, tblSchool.SecondaryContactID.Value, "")
                 Else
                     Dim Searchfrm As New frmSearch
                     AddHandler Searchfrm.ContactSearchCompleted, AddressOf Searchfrm_ContactSearchCompleteSecondaryContact
@@ -497,7 +497,7 @@ Partial Public Class frmSchool
                     Dim contactfrm As New frmCRMContact
                     AddHandler contactfrm.SchoolContactSave, AddressOf Schoolfrm_ThirdContactUpdated
 
-                    contactfrm.Display(CoreV4.formDisplayType.Edit, tblSchool.ThirdContactID, "")
+                    contactfrm.Display(CoreV4.formDisplayType.Edit, tblSchool.ThirdContactID.Value, "")
                 Else
                     Dim Searchfrm As New frmSearch
                     AddHandler Searchfrm.ContactSearchCompleted, AddressOf Searchfrm_ContactSearchCompleteThirdContact

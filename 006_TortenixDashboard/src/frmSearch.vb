@@ -89,6 +89,20 @@ Public Class frmSearch
         Me.ShowDialog()
     End Sub
 
+    ''' <summary>
+    ''' Opens the search from a record card (a school, a payer, a pupil); the card's completion
+    ''' handler links what is found to that record. A payer search opened with a pupil starts on
+    ''' the pupil's last name, the name its payers mostly share.
+    ''' </summary>
+    Public Overloads Sub Display(Of T As Class)(SearchFor As SearchType, OpenWith As T, IncludeArchive As Boolean)
+        Dim pupil = TryCast(OpenWith, Tortenix.DataObject.dtoPupilLookup)
+        If pupil IsNot Nothing Then
+            Me.txtSearch.Text = pupil.LastName
+            DoSearch()
+        End If
+        Display(SearchFor, CByte(0), IncludeArchive)
+    End Sub
+
     Private ReadOnly Property CompareColumn As String
         Get
             Return If(rdoPostCode.Checked, "PostCode", "LastName")

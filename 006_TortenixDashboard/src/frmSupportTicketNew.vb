@@ -146,7 +146,7 @@ Public Class frmSupportTicketNew
                     m_supportTicketEvent.LoginName = CurrenttblUser.ActualLoginID
                     m_supportTicketEvent.Notified = Nothing
                     m_supportTicketEvent.TicketEventDateTime = Now()
-                    m_supportTicket.CustomerNo = CurrentCustomer.CustomerNo
+                    m_supportTicket.CustomerNo = CoreV4.Common.CurrentCustomer.CustomerNo
                     m_supportTicket.IssueSummary = txtIssueSummary.Text
                     ' Values are 0, 1 and 2 for Low, Medium and High, as set in the option list.
                     m_supportTicket.Priority = optPriority.Value
