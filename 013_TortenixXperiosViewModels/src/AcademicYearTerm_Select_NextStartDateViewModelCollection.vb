@@ -21,7 +21,7 @@ Public Class AcademicYearTerm_Select_NextStartDateViewModelCollection
     ''' Constructor for a top-level list. It has no updateable parent, no parent view model and is
     ''' not a dependency, so only the container is kept.
     ''' </summary>
-    Overloads Sub New(ByVal ParentContainerViewModel As IContainerViewModel)
+    Sub New(ByVal ParentContainerViewModel As IContainerViewModel)
         MyBase.New()
         ParentUpdateableViewModel = Nothing
         Me.ParentViewModel = Nothing
@@ -30,7 +30,7 @@ Public Class AcademicYearTerm_Select_NextStartDateViewModelCollection
         InitialiseViewModel()
         DefineMenuToolBar()
     End Sub
-    Overloads Sub New(ByVal ParentUpdateableViewModel As IUpdateableViewModel, _
+    Sub New(ByVal ParentUpdateableViewModel As IUpdateableViewModel, _
                       ByVal ParentContainerViewModel As IContainerViewModel, _
                       Optional ByVal ParentViewModel As IUpdateableViewModel = Nothing)
 

@@ -1879,7 +1879,7 @@ Public Class AcademicYearViewModel
 
 
     Public Overrides Async Function SetDefaultsAsync() As Task(Of Boolean)
-        SetDefaultsAsync = Await MyBase.SetDefaultsAsync()
+        Return Await MyBase.SetDefaultsAsync()
 
     End Function
 

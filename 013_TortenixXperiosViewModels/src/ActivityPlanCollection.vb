@@ -295,9 +295,9 @@ Partial Public Class ActivityPlanViewModelCollection
                 ElseIf ScheduleOwnerType = XperiosEnums.ScheduleOwnerTypeEnum.Contact Then
                     Return LKList.Where(Function(a As ILKServiceTypeViewModel) a.IsTeacherServiceType).ToList
                 ElseIf ScheduleOwnerType = XperiosEnums.ScheduleOwnerTypeEnum.Room Then
-                    Return LKList.Where(Function(x As ILKServiceTypeViewModel) x.Archive = False AndAlso x.ServiceTypeCategory = XperiosEnums.ServiceTypeCategoryEnum.OtherNonTuition).ToList
+                    Return LKList.Where(Function(x As ILKServiceTypeViewModel) x.Archive = False AndAlso x.ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.OtherNonTuition).ToList
                 ElseIf ScheduleOwnerType = XperiosEnums.ScheduleOwnerTypeEnum.Other Then
-                    Return LKList.Where(Function(x As ILKServiceTypeViewModel) x.Archive = False AndAlso x.ServiceTypeCategory = XperiosEnums.ServiceTypeCategoryEnum.Venue).ToList
+                    Return LKList.Where(Function(x As ILKServiceTypeViewModel) x.Archive = False AndAlso x.ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Venue).ToList
                 Else
                     Return LKList.Where(Function(a As ILKServiceTypeViewModel) a.IsCalendarServiceType).ToList
                 End If

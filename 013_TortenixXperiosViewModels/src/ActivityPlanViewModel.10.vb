@@ -20,7 +20,7 @@ Partial Public Class ActivityPlanViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Bootstrapper.ViewModes.List Then
+                    If ViewMode = ViewModeEnum.List Then
                         ' In Visual Basic, comparing a string with "" is also True when the string
                         ' is Nothing. So an unset email and a missing debtor link both hide the
                         ' field in list view.
@@ -82,7 +82,7 @@ Partial Public Class ActivityPlanViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Bootstrapper.ViewModes.List Then
+                    If ViewMode = ViewModeEnum.List Then
                         If Debtor_FinanceEmail = "" Then
                             Return False
                         Else
@@ -134,7 +134,7 @@ Partial Public Class ActivityPlanViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Bootstrapper.ViewModes.List Then
+                    If ViewMode = ViewModeEnum.List Then
                         If Debtor_Mobile1 = "" Then
                             Return False
                         Else
@@ -184,7 +184,7 @@ Partial Public Class ActivityPlanViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Bootstrapper.ViewModes.List Then
+                    If ViewMode = ViewModeEnum.List Then
                         If Debtor_LandLine1 = "" Then
                             Return False
                         Else
@@ -239,7 +239,7 @@ Partial Public Class ActivityPlanViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Bootstrapper.ViewModes.List Then
+                    If ViewMode = ViewModeEnum.List Then
                         ' A nullable Guid is Nothing both when the contact has no value and when
                         ' no debtor is linked. Either case hides the field in list view.
                         If Debtor_ZendevioContactID Is Nothing Then
@@ -297,7 +297,7 @@ Partial Public Class ActivityPlanViewModel
                     ' Both branches return True, so without a user setting this flag shows in
                     ' every view mode, list included. A Boolean has no empty state to hide on.
                     Select Case ViewMode
-                        Case Bootstrapper.ViewModes.List
+                        Case ViewModeEnum.List
 
                             Return True
                         Case Else
@@ -338,7 +338,7 @@ Partial Public Class ActivityPlanViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Bootstrapper.ViewModes.List
+                        Case ViewModeEnum.List
 
                             Return True
                         Case Else
@@ -386,7 +386,7 @@ Partial Public Class ActivityPlanViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Bootstrapper.ViewModes.List Then
+                    If ViewMode = ViewModeEnum.List Then
                         If EventID_EventDsc = "" Then
                             Return False
                         Else
@@ -441,7 +441,7 @@ Partial Public Class ActivityPlanViewModel
                     ' Both branches return True, so a Notspecified centre is always visible, with
                     ' or without a linked event.
                     Select Case ViewMode
-                        Case Bootstrapper.ViewModes.List
+                        Case ViewModeEnum.List
 
                             Return True
                         Case Else
@@ -485,7 +485,7 @@ Partial Public Class ActivityPlanViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Bootstrapper.ViewModes.List Then
+                    If ViewMode = ViewModeEnum.List Then
                         If EventID_VenueDsc = "" Then
                             Return False
                         Else
@@ -537,7 +537,7 @@ Partial Public Class ActivityPlanViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Bootstrapper.ViewModes.List Then
+                    If ViewMode = ViewModeEnum.List Then
                         ' Nothing when the event has no room or no event is linked, which hides
                         ' the field in list view.
                         If EventID_VenueRoom Is Nothing Then
@@ -610,7 +610,7 @@ Partial Public Class ActivityPlanViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Bootstrapper.ViewModes.List Then
+                    If ViewMode = ViewModeEnum.List Then
                         ' On a Date, = Nothing compares against Date.MinValue. That is also what
                         ' EventID_StartDate returns when no event is linked, so an unlinked event
                         ' hides the start date in list view.
@@ -680,7 +680,7 @@ Partial Public Class ActivityPlanViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Bootstrapper.ViewModes.List Then
+                    If ViewMode = ViewModeEnum.List Then
                         ' Date.MinValue, the no-event fallback, equals Nothing here, so list view
                         ' hides the end date when no event is linked.
                         If EventID_EndDate = Nothing Then
@@ -736,7 +736,7 @@ Partial Public Class ActivityPlanViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' Always visible under Notspecified, whatever the view mode or value.
                     Select Case ViewMode
-                        Case Bootstrapper.ViewModes.List
+                        Case ViewModeEnum.List
 
                             Return True
                         Case Else
@@ -818,7 +818,7 @@ Partial Public Class ActivityPlanViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Bootstrapper.ViewModes.List Then
+                    If ViewMode = ViewModeEnum.List Then
                         ' A one-letter code that is Nothing also compares equal to "", so list
                         ' view hides the field when no event is linked.
                         If EventID_Frequency = "" Then
@@ -968,7 +968,7 @@ Partial Public Class ActivityPlanViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Bootstrapper.ViewModes.List Then
+                    If ViewMode = ViewModeEnum.List Then
                         ' A description that is Nothing or empty hides the field in list view. The
                         ' 10000-character limit does not affect visibility.
                         If EventID_FullDsc = "" Then
@@ -1020,7 +1020,7 @@ Partial Public Class ActivityPlanViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Bootstrapper.ViewModes.List Then
+                    If ViewMode = ViewModeEnum.List Then
                         ' An audience that is Nothing or empty hides the field in list view. Other
                         ' modes always show it under Notspecified.
                         If EventID_Audience = "" Then
@@ -1075,7 +1075,7 @@ Partial Public Class ActivityPlanViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Bootstrapper.ViewModes.List Then
+                    If ViewMode = ViewModeEnum.List Then
                         ' Nothing when no section is set or no event is linked. List view then
                         ' hides the field.
                         If EventID_ActivitySection Is Nothing Then
@@ -1129,7 +1129,7 @@ Partial Public Class ActivityPlanViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Bootstrapper.ViewModes.List Then
+                    If ViewMode = ViewModeEnum.List Then
                         ' Nothing when no level is set or no event is linked. List view then hides
                         ' the field.
                         If EventID_ActivityLevel Is Nothing Then

@@ -42,18 +42,18 @@ Partial Public Class ActivityPlanViewModel
                     ' so those modes leave the Select and reach the Return True below. Modify
                     ' returns the same result from inside the block.
                     Select Case ViewMode
-                        Case ActivityPlanViewModel.ViewModeEnum.Edit
+                        Case ViewModeEnum.Edit
 
 
                         ' This field has no Read rule, so it stays visible on read-only records
                         ' unless a user setting hides it.
-                        Case ActivityPlanViewModel.ViewModeEnum.Read
+                        Case ViewModeEnum.Read
 
 
-                        Case ActivityPlanViewModel.ViewModeEnum.ListView
+                        Case ViewModeEnum.ListView
 
 
-                        Case ActivityPlanViewModel.ViewModeEnum.Modify
+                        Case ViewModeEnum.Modify
                             Return True
 
                         Case Else
@@ -170,19 +170,19 @@ Partial Public Class ActivityPlanViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
                     Select Case ViewMode
-                        Case ActivityPlanViewModel.ViewModeEnum.Edit
+                        Case ViewModeEnum.Edit
 
 
-                        Case ActivityPlanViewModel.ViewModeEnum.Read
+                        Case ViewModeEnum.Read
                             ' VB string equality treats Nothing as equal to "", so in Read mode
                             ' the field is hidden both when the text is empty and when no group is
                             ' linked.
                             If GroupID_ServiceTypeDsc = "" Then Return False Else Return True
 
-                        Case ActivityPlanViewModel.ViewModeEnum.ListView
+                        Case ViewModeEnum.ListView
 
 
-                        Case ActivityPlanViewModel.ViewModeEnum.Modify
+                        Case ViewModeEnum.Modify
                             Return True
 
                         Case Else
@@ -231,16 +231,16 @@ Partial Public Class ActivityPlanViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
                     Select Case ViewMode
-                        Case ActivityPlanViewModel.ViewModeEnum.Edit
+                        Case ViewModeEnum.Edit
 
 
-                        Case ActivityPlanViewModel.ViewModeEnum.Read
+                        Case ViewModeEnum.Read
                             If GroupID_InvoiceFrequency = "" Then Return False Else Return True
 
-                        Case ActivityPlanViewModel.ViewModeEnum.ListView
+                        Case ViewModeEnum.ListView
 
 
-                        Case ActivityPlanViewModel.ViewModeEnum.Modify
+                        Case ViewModeEnum.Modify
                             Return True
 
                         Case Else
@@ -292,16 +292,16 @@ Partial Public Class ActivityPlanViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
                     Select Case ViewMode
-                        Case ActivityPlanViewModel.ViewModeEnum.Edit
+                        Case ViewModeEnum.Edit
 
 
-                        Case ActivityPlanViewModel.ViewModeEnum.Read
+                        Case ViewModeEnum.Read
                             If LedgerCode_LedgerCodeDsc = "" Then Return False Else Return True
 
-                        Case ActivityPlanViewModel.ViewModeEnum.ListView
+                        Case ViewModeEnum.ListView
 
 
-                        Case ActivityPlanViewModel.ViewModeEnum.Modify
+                        Case ViewModeEnum.Modify
                             Return True
 
                         Case Else
@@ -349,16 +349,16 @@ Partial Public Class ActivityPlanViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
                     Select Case ViewMode
-                        Case ActivityPlanViewModel.ViewModeEnum.Edit
+                        Case ViewModeEnum.Edit
 
 
-                        Case ActivityPlanViewModel.ViewModeEnum.Read
+                        Case ViewModeEnum.Read
                             If LedgerCode_LedgerCodeRef = "" Then Return False Else Return True
 
-                        Case ActivityPlanViewModel.ViewModeEnum.ListView
+                        Case ViewModeEnum.ListView
 
 
-                        Case ActivityPlanViewModel.ViewModeEnum.Modify
+                        Case ViewModeEnum.Modify
                             Return True
 
                         Case Else
@@ -438,18 +438,18 @@ Partial Public Class ActivityPlanViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
                     Select Case ViewMode
-                        Case ActivityPlanViewModel.ViewModeEnum.Edit
+                        Case ViewModeEnum.Edit
 
 
-                        Case ActivityPlanViewModel.ViewModeEnum.Read
+                        Case ViewModeEnum.Read
                             ' For an Integer, Nothing is 0, so in Read mode this hides the field
                             ' when the type code is 0. Codes 10 and 60 stay visible.
                             If LedgerCode_LedgerCodeType = Nothing Then Return False Else Return True
 
-                        Case ActivityPlanViewModel.ViewModeEnum.ListView
+                        Case ViewModeEnum.ListView
 
 
-                        Case ActivityPlanViewModel.ViewModeEnum.Modify
+                        Case ViewModeEnum.Modify
                             Return True
 
                         Case Else
@@ -523,18 +523,18 @@ Partial Public Class ActivityPlanViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
                     Select Case ViewMode
-                        Case ActivityPlanViewModel.ViewModeEnum.Edit
+                        Case ViewModeEnum.Edit
 
 
                         ' Archive has no Read rule, so it shows on read-only records unless a user
                         ' setting hides it.
-                        Case ActivityPlanViewModel.ViewModeEnum.Read
+                        Case ViewModeEnum.Read
 
 
-                        Case ActivityPlanViewModel.ViewModeEnum.ListView
+                        Case ViewModeEnum.ListView
 
 
-                        Case ActivityPlanViewModel.ViewModeEnum.Modify
+                        Case ViewModeEnum.Modify
                             Return True
 
                         Case Else
@@ -587,16 +587,16 @@ Partial Public Class ActivityPlanViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
                     Select Case ViewMode
-                        Case ActivityPlanViewModel.ViewModeEnum.Edit
+                        Case ViewModeEnum.Edit
 
 
-                        Case ActivityPlanViewModel.ViewModeEnum.Read
+                        Case ViewModeEnum.Read
                             If SchoolID_ContactName = "" Then Return False Else Return True
 
-                        Case ActivityPlanViewModel.ViewModeEnum.ListView
+                        Case ViewModeEnum.ListView
 
 
-                        Case ActivityPlanViewModel.ViewModeEnum.Modify
+                        Case ViewModeEnum.Modify
                             Return True
 
                         Case Else
@@ -643,16 +643,16 @@ Partial Public Class ActivityPlanViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
                     Select Case ViewMode
-                        Case ActivityPlanViewModel.ViewModeEnum.Edit
+                        Case ViewModeEnum.Edit
 
 
-                        Case ActivityPlanViewModel.ViewModeEnum.Read
+                        Case ViewModeEnum.Read
                             If SchoolID_DFENumber = "" Then Return False Else Return True
 
-                        Case ActivityPlanViewModel.ViewModeEnum.ListView
+                        Case ViewModeEnum.ListView
 
 
-                        Case ActivityPlanViewModel.ViewModeEnum.Modify
+                        Case ViewModeEnum.Modify
                             Return True
 
                         Case Else
@@ -736,18 +736,18 @@ Partial Public Class ActivityPlanViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
                     Select Case ViewMode
-                        Case ActivityPlanViewModel.ViewModeEnum.Edit
+                        Case ViewModeEnum.Edit
 
 
-                        Case ActivityPlanViewModel.ViewModeEnum.Read
+                        Case ViewModeEnum.Read
                             ' Nothing and "" both hide the billing method in Read mode, because VB
                             ' string equality counts Nothing as empty.
                             If SchoolID_BillingMethod = "" Then Return False Else Return True
 
-                        Case ActivityPlanViewModel.ViewModeEnum.ListView
+                        Case ViewModeEnum.ListView
 
 
-                        Case ActivityPlanViewModel.ViewModeEnum.Modify
+                        Case ViewModeEnum.Modify
                             Return True
 
                         Case Else
@@ -830,18 +830,18 @@ Partial Public Class ActivityPlanViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
                     Select Case ViewMode
-                        Case ActivityPlanViewModel.ViewModeEnum.Edit
+                        Case ViewModeEnum.Edit
 
 
-                        Case ActivityPlanViewModel.ViewModeEnum.Read
+                        Case ViewModeEnum.Read
                             ' Area is a Guid?. Read mode hides it when it has no value, which
                             ' includes the case where no school is linked.
                             If SchoolID_Area Is Nothing Then Return False Else Return True
 
-                        Case ActivityPlanViewModel.ViewModeEnum.ListView
+                        Case ViewModeEnum.ListView
 
 
-                        Case ActivityPlanViewModel.ViewModeEnum.Modify
+                        Case ViewModeEnum.Modify
                             Return True
 
                         Case Else
@@ -886,18 +886,18 @@ Partial Public Class ActivityPlanViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
                     Select Case ViewMode
-                        Case ActivityPlanViewModel.ViewModeEnum.Edit
+                        Case ViewModeEnum.Edit
 
 
                         ' SchoolType is a non-nullable Guid, so Read mode has no Nothing test and
                         ' the field stays visible.
-                        Case ActivityPlanViewModel.ViewModeEnum.Read
+                        Case ViewModeEnum.Read
 
 
-                        Case ActivityPlanViewModel.ViewModeEnum.ListView
+                        Case ViewModeEnum.ListView
 
 
-                        Case ActivityPlanViewModel.ViewModeEnum.Modify
+                        Case ViewModeEnum.Modify
                             Return True
 
                         Case Else
@@ -942,18 +942,18 @@ Partial Public Class ActivityPlanViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
                     Select Case ViewMode
-                        Case ActivityPlanViewModel.ViewModeEnum.Edit
+                        Case ViewModeEnum.Edit
 
 
-                        Case ActivityPlanViewModel.ViewModeEnum.Read
+                        Case ViewModeEnum.Read
                             ' Hidden in Read mode when Funding has no value, including when no
                             ' school is linked.
                             If SchoolID_Funding Is Nothing Then Return False Else Return True
 
-                        Case ActivityPlanViewModel.ViewModeEnum.ListView
+                        Case ViewModeEnum.ListView
 
 
-                        Case ActivityPlanViewModel.ViewModeEnum.Modify
+                        Case ViewModeEnum.Modify
                             Return True
 
                         Case Else
@@ -998,18 +998,18 @@ Partial Public Class ActivityPlanViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
                     Select Case ViewMode
-                        Case ActivityPlanViewModel.ViewModeEnum.Edit
+                        Case ViewModeEnum.Edit
 
 
-                        Case ActivityPlanViewModel.ViewModeEnum.Read
+                        Case ViewModeEnum.Read
                             ' Hidden in Read mode when LocalAuthority has no value, including when
                             ' no school is linked.
                             If SchoolID_LocalAuthority Is Nothing Then Return False Else Return True
 
-                        Case ActivityPlanViewModel.ViewModeEnum.ListView
+                        Case ViewModeEnum.ListView
 
 
-                        Case ActivityPlanViewModel.ViewModeEnum.Modify
+                        Case ViewModeEnum.Modify
                             Return True
 
                         Case Else
@@ -1054,18 +1054,18 @@ Partial Public Class ActivityPlanViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
                     Select Case ViewMode
-                        Case ActivityPlanViewModel.ViewModeEnum.Edit
+                        Case ViewModeEnum.Edit
 
 
-                        Case ActivityPlanViewModel.ViewModeEnum.Read
+                        Case ViewModeEnum.Read
                             ' Hidden in Read mode when Ward has no value, including when no school
                             ' is linked.
                             If SchoolID_Ward Is Nothing Then Return False Else Return True
 
-                        Case ActivityPlanViewModel.ViewModeEnum.ListView
+                        Case ViewModeEnum.ListView
 
 
-                        Case ActivityPlanViewModel.ViewModeEnum.Modify
+                        Case ViewModeEnum.Modify
                             Return True
 
                         Case Else
@@ -1111,18 +1111,18 @@ Partial Public Class ActivityPlanViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
                     Select Case ViewMode
-                        Case ActivityPlanViewModel.ViewModeEnum.Edit
+                        Case ViewModeEnum.Edit
 
 
-                        Case ActivityPlanViewModel.ViewModeEnum.Read
+                        Case ViewModeEnum.Read
                             ' Hidden in Read mode when SchoolCategory has no value, including when
                             ' no school is linked.
                             If SchoolID_SchoolCategory Is Nothing Then Return False Else Return True
 
-                        Case ActivityPlanViewModel.ViewModeEnum.ListView
+                        Case ViewModeEnum.ListView
 
 
-                        Case ActivityPlanViewModel.ViewModeEnum.Modify
+                        Case ViewModeEnum.Modify
                             Return True
 
                         Case Else
@@ -1202,20 +1202,20 @@ Partial Public Class ActivityPlanViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
                     Select Case ViewMode
-                        Case ActivityPlanViewModel.ViewModeEnum.Edit
+                        Case ViewModeEnum.Edit
 
 
                         ' Read mode has no zero check here. 0 formats as "Standard Breaks", and
                         ' the field stays visible.
-                        Case ActivityPlanViewModel.ViewModeEnum.Read
+                        Case ViewModeEnum.Read
 
 
                         ' ListView falls out of the Select with no rule and is shown by the Return
                         ' True below.
-                        Case ActivityPlanViewModel.ViewModeEnum.ListView
+                        Case ViewModeEnum.ListView
 
 
-                        Case ActivityPlanViewModel.ViewModeEnum.Modify
+                        Case ViewModeEnum.Modify
                             Return True
 
                         Case Else

@@ -30,7 +30,7 @@ Partial Public Class ActivityPlanViewModel
                 ' Allowance plans hide it for any owner.
                 If ParentCollection.ScheduleOwnerType = XperiosEnums.ScheduleOwnerTypeEnum.Debtor OrElse ParentCollection.ScheduleOwnerType = XperiosEnums.ScheduleOwnerTypeEnum.Group Then
                     Return TortenixCoreEnums.CheckVisibilityEnum.Hide
-                ElseIf ServiceType_ServiceTypeCategory = XperiosEnums.ServiceTypeCategoryEnum.Allowance Then
+                ElseIf ServiceType_ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Allowance Then
                     Return TortenixCoreEnums.CheckVisibilityEnum.Hide
                 End If
                 Return TortenixCoreEnums.CheckVisibilityEnum.Notspecified
@@ -38,38 +38,38 @@ Partial Public Class ActivityPlanViewModel
             Case "GroupID"
                 ' Shown only for the group category, and never when the root view model is a
                 ' GroupViewModel.
-                Return If((ServiceType_ServiceTypeCategory = XperiosEnums.ServiceTypeCategoryEnum.Group AndAlso Not TypeOf RootViewModel Is GroupViewModel),
+                Return If((ServiceType_ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Group AndAlso Not TypeOf RootViewModel Is GroupViewModel),
                            TortenixCoreEnums.CheckVisibilityEnum.Notspecified, TortenixCoreEnums.CheckVisibilityEnum.Hide)
             Case "EventID"
                 ' Same rule as GroupID, using the event category and EventViewModel.
-                Return If(ServiceType_ServiceTypeCategory = XperiosEnums.ServiceTypeCategoryEnum.Event AndAlso
+                Return If(ServiceType_ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Event AndAlso
                           Not TypeOf RootViewModel Is EventViewModel, TortenixCoreEnums.CheckVisibilityEnum.Notspecified, TortenixCoreEnums.CheckVisibilityEnum.Hide)
 
             Case "Debtor"
                 ' Debtor, ActivityRate, OrderNo and Discount share one condition: shown for
                 ' tuition fee and scheduled purchase plans, hidden for every other category.
-                Return If(ServiceType_ServiceTypeCategory = XperiosEnums.ServiceTypeCategoryEnum.Tuitionfee OrElse ServiceType_ServiceTypeCategory = XperiosEnums.ServiceTypeCategoryEnum.Scheduledpurchase,
+                Return If(ServiceType_ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Tuitionfee OrElse ServiceType_ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Scheduledpurchase,
                           TortenixCoreEnums.CheckVisibilityEnum.Show, TortenixCoreEnums.CheckVisibilityEnum.Hide)
             Case "ActivityRate"
-                Return If(ServiceType_ServiceTypeCategory = XperiosEnums.ServiceTypeCategoryEnum.Tuitionfee OrElse ServiceType_ServiceTypeCategory = XperiosEnums.ServiceTypeCategoryEnum.Scheduledpurchase,
+                Return If(ServiceType_ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Tuitionfee OrElse ServiceType_ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Scheduledpurchase,
                           TortenixCoreEnums.CheckVisibilityEnum.Show, TortenixCoreEnums.CheckVisibilityEnum.Hide)
             Case "VATCode"
                 ' VATCode uses the same condition and also needs UseVAT on the current
                 ' configuration.
-                Return If((ServiceType_ServiceTypeCategory = XperiosEnums.ServiceTypeCategoryEnum.Tuitionfee OrElse ServiceType_ServiceTypeCategory = XperiosEnums.ServiceTypeCategoryEnum.Scheduledpurchase) AndAlso XperiosViewModel.CurrentConfiguration.UseVAT,
+                Return If((ServiceType_ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Tuitionfee OrElse ServiceType_ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Scheduledpurchase) AndAlso XperiosViewModel.CurrentConfiguration.UseVAT,
                           TortenixCoreEnums.CheckVisibilityEnum.Show, TortenixCoreEnums.CheckVisibilityEnum.Hide)
             Case "OrderNo"
-                Return If(ServiceType_ServiceTypeCategory = XperiosEnums.ServiceTypeCategoryEnum.Tuitionfee OrElse ServiceType_ServiceTypeCategory = XperiosEnums.ServiceTypeCategoryEnum.Scheduledpurchase,
+                Return If(ServiceType_ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Tuitionfee OrElse ServiceType_ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Scheduledpurchase,
                           TortenixCoreEnums.CheckVisibilityEnum.Show, TortenixCoreEnums.CheckVisibilityEnum.Hide)
             Case "Discount"
-                Return If(ServiceType_ServiceTypeCategory = XperiosEnums.ServiceTypeCategoryEnum.Tuitionfee OrElse ServiceType_ServiceTypeCategory = XperiosEnums.ServiceTypeCategoryEnum.Scheduledpurchase,
+                Return If(ServiceType_ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Tuitionfee OrElse ServiceType_ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Scheduledpurchase,
                           TortenixCoreEnums.CheckVisibilityEnum.Show, TortenixCoreEnums.CheckVisibilityEnum.Hide)
             Case "LinkedToTerms"
                 ' Invoice frequency "T" is checked before the category, so it hides the field
                 ' whatever the category is.
                 If ServiceType_InvoiceFrequency = "T" Then
                     Return TortenixCoreEnums.CheckVisibilityEnum.Hide
-                ElseIf ServiceType_ServiceTypeCategory = XperiosEnums.ServiceTypeCategoryEnum.Event OrElse ServiceType_ServiceTypeCategory = XperiosEnums.ServiceTypeCategoryEnum.Assessment OrElse ServiceType_ServiceTypeCategory = XperiosEnums.ServiceTypeCategoryEnum.Exam Then
+                ElseIf ServiceType_ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Event OrElse ServiceType_ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Assessment OrElse ServiceType_ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Exam Then
                     Return TortenixCoreEnums.CheckVisibilityEnum.Hide
                 ElseIf ParentCollection.LKAcademicYearTermViewModelList IsNot Nothing AndAlso ParentCollection.LKAcademicYearTermViewModelList.Any(Function(x) x.TermNo = 1) Then
                     Return TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -77,7 +77,7 @@ Partial Public Class ActivityPlanViewModel
                 Return TortenixCoreEnums.CheckVisibilityEnum.Hide
             Case "Virtual"
                 ' Every category except allowance shows this field.
-                Return If(ServiceType_ServiceTypeCategory = XperiosEnums.ServiceTypeCategoryEnum.Allowance, TortenixCoreEnums.CheckVisibilityEnum.Hide, TortenixCoreEnums.CheckVisibilityEnum.Show)
+                Return If(ServiceType_ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Allowance, TortenixCoreEnums.CheckVisibilityEnum.Hide, TortenixCoreEnums.CheckVisibilityEnum.Show)
             Case Else
                 Return TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 

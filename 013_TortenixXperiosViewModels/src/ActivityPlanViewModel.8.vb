@@ -1,6 +1,6 @@
 Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.DataProxy
-Imports TortenixCoreEnums = Tortenix.Xperios.Core.Enums
+Imports TortenixCoreEnums = Tortenix.Xperios.Core.TortenixCoreEnums
 
 Partial Public Class ActivityPlanViewModel
 #Region " PROPERTIES "

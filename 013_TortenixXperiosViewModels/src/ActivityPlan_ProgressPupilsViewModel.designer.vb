@@ -28,7 +28,7 @@ Public Class ActivityPlan_ProgressPupilsViewModel
     <VSEditor("tblAcademicYear", "AcademicYear")>
     Public Property AcademicYear() As System.Guid
         Get
-            If TortenixCoreAppManagement.Bootstrapper.IsDesignMode Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
+            If Bootstrapper.IsDesignMode Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
             If Me.ItemModel IsNot Nothing Then
                 Return Me.ItemModel.AcademicYear
             Else
@@ -84,7 +84,7 @@ Public Class ActivityPlan_ProgressPupilsViewModel
     <VSEditor("tblAcademicYearTerm", "AcademicYearTerm")>
     Public Property AcademicYearTerm() As System.Guid
         Get
-            If TortenixCoreAppManagement.Bootstrapper.IsDesignMode Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
+            If Bootstrapper.IsDesignMode Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
             If Me.ItemModel IsNot Nothing Then
                 Return Me.ItemModel.AcademicYearTerm
             Else
@@ -140,7 +140,7 @@ Public Class ActivityPlan_ProgressPupilsViewModel
     <VSEditor("tblActivity", "ActivityDsc", MaxLength:=100)>
     Public Property ActivityDsc() As System.String
         Get
-            If TortenixCoreAppManagement.Bootstrapper.IsDesignMode Then Return "(ActivityDsc Value)"
+            If Bootstrapper.IsDesignMode Then Return "(ActivityDsc Value)"
             If Me.ItemModel IsNot Nothing Then
                 Return Me.ItemModel.ActivityDsc
             Else
@@ -199,7 +199,7 @@ Public Class ActivityPlan_ProgressPupilsViewModel
     <VSEditor("", "ActivityPlanDsc", MaxLength:=100)>
     Public Property ActivityPlanDsc() As System.String
         Get
-            If TortenixCoreAppManagement.Bootstrapper.IsDesignMode Then Return "(ActivityPlanDsc Value)"
+            If Bootstrapper.IsDesignMode Then Return "(ActivityPlanDsc Value)"
             If Me.ItemModel IsNot Nothing Then
                 Return Me.ItemModel.ActivityPlanDsc
             Else
@@ -269,7 +269,7 @@ Public Class ActivityPlan_ProgressPupilsViewModel
     <VSEditor("tblActivityPlan", "ActivityPlanEndDate")>
     Public Property ActivityPlanEndDate() As System.Nullable(Of System.DateTime)
         Get
-            If TortenixCoreAppManagement.Bootstrapper.IsDesignMode Then Return CDate("01-Jan-2000")
+            If Bootstrapper.IsDesignMode Then Return CDate("01-Jan-2000")
             If Me.ItemModel IsNot Nothing Then
                 If Me.ItemModel.ActivityPlanEndDate.HasValue Then
                     Return Me.ItemModel.ActivityPlanEndDate
@@ -347,7 +347,7 @@ Public Class ActivityPlan_ProgressPupilsViewModel
     <VSEditor("", "ActivityPlanYear")>
     Public Property ActivityPlanYear() As System.Guid
         Get
-            If TortenixCoreAppManagement.Bootstrapper.IsDesignMode Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
+            If Bootstrapper.IsDesignMode Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
             If Me.ItemModel IsNot Nothing Then
                 Return Me.ItemModel.ActivityPlanYear
             Else
@@ -403,7 +403,7 @@ Public Class ActivityPlan_ProgressPupilsViewModel
     <VSEditor("tblConfiguration", "BusinessName", MaxLength:=128)>
     Public Property BusinessName() As System.String
         Get
-            If TortenixCoreAppManagement.Bootstrapper.IsDesignMode Then Return "(BusinessName Value)"
+            If Bootstrapper.IsDesignMode Then Return "(BusinessName Value)"
             If Me.ItemModel IsNot Nothing Then
                 Return Me.ItemModel.BusinessName
             Else
@@ -462,7 +462,7 @@ Public Class ActivityPlan_ProgressPupilsViewModel
     <VSEditor("", "BusinessTelNo", MaxLength:=30)>
     Public Property BusinessTelNo() As System.String
         Get
-            If TortenixCoreAppManagement.Bootstrapper.IsDesignMode Then Return "(BusinessTelNo Value)"
+            If Bootstrapper.IsDesignMode Then Return "(BusinessTelNo Value)"
             If Me.ItemModel IsNot Nothing Then
                 Return Me.ItemModel.BusinessTelNo
             Else
@@ -521,7 +521,7 @@ Public Class ActivityPlan_ProgressPupilsViewModel
     <VSEditor("tblContact", "ContactName", MaxLength:=100)>
     Public Property ContactName() As System.String
         Get
-            If TortenixCoreAppManagement.Bootstrapper.IsDesignMode Then Return "(ContactName Value)"
+            If Bootstrapper.IsDesignMode Then Return "(ContactName Value)"
             If Me.ItemModel IsNot Nothing Then
                 Return Me.ItemModel.ContactName
             Else
@@ -580,7 +580,7 @@ Public Class ActivityPlan_ProgressPupilsViewModel
     <VSEditor("tblTuitionApplicant", "Debtor")>
     Public Property Debtor() As System.Nullable(Of System.Guid)
         Get
-            If TortenixCoreAppManagement.Bootstrapper.IsDesignMode Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
+            If Bootstrapper.IsDesignMode Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
             If Me.ItemModel IsNot Nothing Then
                 If Me.ItemModel.Debtor.HasValue Then
                     Return Me.ItemModel.Debtor
@@ -657,7 +657,7 @@ Public Class ActivityPlan_ProgressPupilsViewModel
     <VSEditor("", "DebtorEmail", MaxLength:=100)>
     Public Property DebtorEmail() As System.String
         Get
-            If TortenixCoreAppManagement.Bootstrapper.IsDesignMode Then Return "(DebtorEmail Value)"
+            If Bootstrapper.IsDesignMode Then Return "(DebtorEmail Value)"
             If Me.ItemModel IsNot Nothing Then
                 Return Me.ItemModel.DebtorEmail
             Else
@@ -716,7 +716,7 @@ Public Class ActivityPlan_ProgressPupilsViewModel
     <VSEditor("", "DebtorFirstName", MaxLength:=30)>
     Public Property DebtorFirstName() As System.String
         Get
-            If TortenixCoreAppManagement.Bootstrapper.IsDesignMode Then Return "(DebtorFirstName Value)"
+            If Bootstrapper.IsDesignMode Then Return "(DebtorFirstName Value)"
             If Me.ItemModel IsNot Nothing Then
                 Return Me.ItemModel.DebtorFirstName
             Else
@@ -775,7 +775,7 @@ Public Class ActivityPlan_ProgressPupilsViewModel
     <VSEditor("", "DebtorLastName", MaxLength:=30)>
     Public Property DebtorLastName() As System.String
         Get
-            If TortenixCoreAppManagement.Bootstrapper.IsDesignMode Then Return "(DebtorLastName Value)"
+            If Bootstrapper.IsDesignMode Then Return "(DebtorLastName Value)"
             If Me.ItemModel IsNot Nothing Then
                 Return Me.ItemModel.DebtorLastName
             Else
@@ -834,7 +834,7 @@ Public Class ActivityPlan_ProgressPupilsViewModel
     <VSEditor("", "DebtorTitle", MaxLength:=10)>
     Public Property DebtorTitle() As System.String
         Get
-            If TortenixCoreAppManagement.Bootstrapper.IsDesignMode Then Return "(DebtorTitle Value)"
+            If Bootstrapper.IsDesignMode Then Return "(DebtorTitle Value)"
             If Me.ItemModel IsNot Nothing Then
                 Return Me.ItemModel.DebtorTitle
             Else
@@ -893,7 +893,7 @@ Public Class ActivityPlan_ProgressPupilsViewModel
     <VSEditor("", "FirstName", MaxLength:=30)>
     Public Property FirstName() As System.String
         Get
-            If TortenixCoreAppManagement.Bootstrapper.IsDesignMode Then Return "(FirstName Value)"
+            If Bootstrapper.IsDesignMode Then Return "(FirstName Value)"
             If Me.ItemModel IsNot Nothing Then
                 Return Me.ItemModel.FirstName
             Else
@@ -952,7 +952,7 @@ Public Class ActivityPlan_ProgressPupilsViewModel
     <VSEditor("", "FromEmail", MaxLength:=128)>
     Public Property FromEmail() As System.String
         Get
-            If TortenixCoreAppManagement.Bootstrapper.IsDesignMode Then Return "(FromEmail Value)"
+            If Bootstrapper.IsDesignMode Then Return "(FromEmail Value)"
             If Me.ItemModel IsNot Nothing Then
                 Return Me.ItemModel.FromEmail
             Else
@@ -1011,7 +1011,7 @@ Public Class ActivityPlan_ProgressPupilsViewModel
     <VSEditor("tblActivityPlanYear", "NewActivityPlan")>
     Public Property NewActivityPlan() As System.Nullable(Of System.Guid)
         Get
-            If TortenixCoreAppManagement.Bootstrapper.IsDesignMode Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
+            If Bootstrapper.IsDesignMode Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
             If Me.ItemModel IsNot Nothing Then
                 If Me.ItemModel.NewActivityPlan.HasValue Then
                     Return Me.ItemModel.NewActivityPlan
@@ -1088,7 +1088,7 @@ Public Class ActivityPlan_ProgressPupilsViewModel
     <VSEditor("tblActivityPlanYear", "NewActivityPlanYear")>
     Public Property NewActivityPlanYear() As System.Nullable(Of System.Guid)
         Get
-            If TortenixCoreAppManagement.Bootstrapper.IsDesignMode Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
+            If Bootstrapper.IsDesignMode Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
             If Me.ItemModel IsNot Nothing Then
                 If Me.ItemModel.NewActivityPlanYear.HasValue Then
                     Return Me.ItemModel.NewActivityPlanYear
@@ -1165,7 +1165,7 @@ Public Class ActivityPlan_ProgressPupilsViewModel
     <VSEditor("tblPupilSchool", "NewSchoolID")>
     Public Property NewSchoolID() As System.Nullable(Of System.Guid)
         Get
-            If TortenixCoreAppManagement.Bootstrapper.IsDesignMode Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
+            If Bootstrapper.IsDesignMode Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
             If Me.ItemModel IsNot Nothing Then
                 If Me.ItemModel.NewSchoolID.HasValue Then
                     Return Me.ItemModel.NewSchoolID
@@ -1242,7 +1242,7 @@ Public Class ActivityPlan_ProgressPupilsViewModel
     <VSEditor("", "PreviousAcademicYearEnd")>
     Public Property PreviousAcademicYearEnd() As System.Nullable(Of System.DateTime)
         Get
-            If TortenixCoreAppManagement.Bootstrapper.IsDesignMode Then Return Date.MinValue
+            If Bootstrapper.IsDesignMode Then Return Date.MinValue
             If Me.ItemModel IsNot Nothing Then
                 If Me.ItemModel.PreviousAcademicYearEnd.HasValue Then
                     Return Me.ItemModel.PreviousAcademicYearEnd
@@ -1316,7 +1316,7 @@ Public Class ActivityPlan_ProgressPupilsViewModel
     <VSEditor("tblServiceType", "ProgressActivitiesAutomatically")>
     Public Property ProgressActivitiesAutomatically() As System.Boolean
         Get
-            If TortenixCoreAppManagement.Bootstrapper.IsDesignMode Then Return Nothing
+            If Bootstrapper.IsDesignMode Then Return Nothing
             If Me.ItemModel IsNot Nothing Then
                 Return Me.ItemModel.ProgressActivitiesAutomatically
             Else
@@ -1372,7 +1372,7 @@ Public Class ActivityPlan_ProgressPupilsViewModel
     <VSEditor("tblServiceType", "ProgressActivitiesDiscountsReApply")>
     Public Property ProgressActivitiesDiscountsReApply() As System.Boolean
         Get
-            If TortenixCoreAppManagement.Bootstrapper.IsDesignMode Then Return Nothing
+            If Bootstrapper.IsDesignMode Then Return Nothing
             If Me.ItemModel IsNot Nothing Then
                 Return Me.ItemModel.ProgressActivitiesDiscountsReApply
             Else
@@ -1428,7 +1428,7 @@ Public Class ActivityPlan_ProgressPupilsViewModel
     <VSEditor("tblServiceType", "ProgressActivitiesToNewActivityPlan")>
     Public Property ProgressActivitiesToNewActivityPlan() As System.Boolean
         Get
-            If TortenixCoreAppManagement.Bootstrapper.IsDesignMode Then Return Nothing
+            If Bootstrapper.IsDesignMode Then Return Nothing
             If Me.ItemModel IsNot Nothing Then
                 Return Me.ItemModel.ProgressActivitiesToNewActivityPlan
             Else
@@ -1484,7 +1484,7 @@ Public Class ActivityPlan_ProgressPupilsViewModel
     <VSEditor("tblServiceType", "ProgressWhenNoSchool")>
     Public Property ProgressWhenNoSchool() As System.Boolean
         Get
-            If TortenixCoreAppManagement.Bootstrapper.IsDesignMode Then Return Nothing
+            If Bootstrapper.IsDesignMode Then Return Nothing
             If Me.ItemModel IsNot Nothing Then
                 Return Me.ItemModel.ProgressWhenNoSchool
             Else
@@ -1540,7 +1540,7 @@ Public Class ActivityPlan_ProgressPupilsViewModel
     <VSEditor("tblTuitionApplicant", "PupilID")>
     Public Property PupilID() As System.Nullable(Of System.Guid)
         Get
-            If TortenixCoreAppManagement.Bootstrapper.IsDesignMode Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
+            If Bootstrapper.IsDesignMode Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
             If Me.ItemModel IsNot Nothing Then
                 If Me.ItemModel.PupilID.HasValue Then
                     Return Me.ItemModel.PupilID
@@ -1617,7 +1617,7 @@ Public Class ActivityPlan_ProgressPupilsViewModel
     <VSEditor("", "PupilSchoolYear")>
     Public Property PupilSchoolYear() As System.Int32
         Get
-            If TortenixCoreAppManagement.Bootstrapper.IsDesignMode Then Return 1
+            If Bootstrapper.IsDesignMode Then Return 1
             If Me.ItemModel IsNot Nothing Then
                 Return Me.ItemModel.PupilSchoolYear
             Else
@@ -1675,7 +1675,7 @@ Public Class ActivityPlan_ProgressPupilsViewModel
     <VSEditor("tblTuitionApplicant", "Remission")>
     Public Property Remission() As System.Nullable(Of System.Guid)
         Get
-            If TortenixCoreAppManagement.Bootstrapper.IsDesignMode Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
+            If Bootstrapper.IsDesignMode Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
             If Me.ItemModel IsNot Nothing Then
                 If Me.ItemModel.Remission.HasValue Then
                     Return Me.ItemModel.Remission
@@ -1752,7 +1752,7 @@ Public Class ActivityPlan_ProgressPupilsViewModel
     <VSEditor("", "ReplyEmail", MaxLength:=128)>
     Public Property ReplyEmail() As System.String
         Get
-            If TortenixCoreAppManagement.Bootstrapper.IsDesignMode Then Return "(ReplyEmail Value)"
+            If Bootstrapper.IsDesignMode Then Return "(ReplyEmail Value)"
             If Me.ItemModel IsNot Nothing Then
                 Return Me.ItemModel.ReplyEmail
             Else
@@ -1811,7 +1811,7 @@ Public Class ActivityPlan_ProgressPupilsViewModel
     <VSEditor("", "SchoolYearTo")>
     Public Property SchoolYearTo() As System.Int32
         Get
-            If TortenixCoreAppManagement.Bootstrapper.IsDesignMode Then Return 1
+            If Bootstrapper.IsDesignMode Then Return 1
             If Me.ItemModel IsNot Nothing Then
                 Return Me.ItemModel.SchoolYearTo
             Else
@@ -1869,7 +1869,7 @@ Public Class ActivityPlan_ProgressPupilsViewModel
     <VSEditor("tblServiceType", "ServiceType")>
     Public Property ServiceType() As System.Guid
         Get
-            If TortenixCoreAppManagement.Bootstrapper.IsDesignMode Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
+            If Bootstrapper.IsDesignMode Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
             If Me.ItemModel IsNot Nothing Then
                 Return Me.ItemModel.ServiceType
             Else
@@ -1925,7 +1925,7 @@ Public Class ActivityPlan_ProgressPupilsViewModel
     <VSEditor("tblServiceType", "ServiceTypeCategory")>
     Public Property ServiceTypeCategory() As System.Byte
         Get
-            If TortenixCoreAppManagement.Bootstrapper.IsDesignMode Then Return 1
+            If Bootstrapper.IsDesignMode Then Return 1
             If Me.ItemModel IsNot Nothing Then
                 Return Me.ItemModel.ServiceTypeCategory
             Else
@@ -1981,7 +1981,7 @@ Public Class ActivityPlan_ProgressPupilsViewModel
     <VSEditor("", "StartAcademicYear")>
     Public Property StartAcademicYear() As System.Nullable(Of System.DateTime)
         Get
-            If TortenixCoreAppManagement.Bootstrapper.IsDesignMode Then Return Date.MinValue
+            If Bootstrapper.IsDesignMode Then Return Date.MinValue
             If Me.ItemModel IsNot Nothing Then
                 If Me.ItemModel.StartAcademicYear.HasValue Then
                     Return Me.ItemModel.StartAcademicYear
@@ -2055,7 +2055,7 @@ Public Class ActivityPlan_ProgressPupilsViewModel
     <VSEditor("tblTuitionApplicant", "Subsidy")>
     Public Property Subsidy() As System.Nullable(Of System.Guid)
         Get
-            If TortenixCoreAppManagement.Bootstrapper.IsDesignMode Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
+            If Bootstrapper.IsDesignMode Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
             If Me.ItemModel IsNot Nothing Then
                 If Me.ItemModel.Subsidy.HasValue Then
                     Return Me.ItemModel.Subsidy
@@ -2132,7 +2132,7 @@ Public Class ActivityPlan_ProgressPupilsViewModel
     <VSEditor("tblTuitionApplicant", "TuitionApplicant")>
     Public Property TuitionApplicant() As System.Guid
         Get
-            If TortenixCoreAppManagement.Bootstrapper.IsDesignMode Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
+            If Bootstrapper.IsDesignMode Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
             If Me.ItemModel IsNot Nothing Then
                 Return Me.ItemModel.TuitionApplicant
             Else
@@ -2188,7 +2188,7 @@ Public Class ActivityPlan_ProgressPupilsViewModel
     <VSEditor("tblActivityPlan", "VenueID")>
     Public Property VenueID() As System.Nullable(Of System.Guid)
         Get
-            If TortenixCoreAppManagement.Bootstrapper.IsDesignMode Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
+            If Bootstrapper.IsDesignMode Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
             If Me.ItemModel IsNot Nothing Then
                 If Me.ItemModel.VenueID.HasValue Then
                     Return Me.ItemModel.VenueID
@@ -2274,7 +2274,7 @@ Public Class ActivityPlan_ProgressPupilsViewModel
 
 
     Public Sub New(ByVal ParentCollection As ActivityPlan_ProgressPupilsViewModelCollection, ByVal Attach As Boolean)
-        If TortenixCoreAppManagement.Bootstrapper.IsDesignMode Then
+        If Bootstrapper.IsDesignMode Then
             'do nothing
         Else
             Me.ParentListCollection = ParentCollection : Me.Attached = Attach

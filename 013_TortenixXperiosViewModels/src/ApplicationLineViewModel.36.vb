@@ -77,7 +77,7 @@ Partial Public Class ApplicationLineViewModel
         Get
             ' Design mode returns a fixed placeholder so the form designer can render the field
             ' without a loaded service type.
-            If Tortenix.Core.ViewModels.Bootstrapper.CheckIfApplicationIsInDesignMode Then Return "(WithdrawalEmailText Value)"
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return "(WithdrawalEmailText Value)"
             ' The null-conditional read yields Nothing when no service type is linked. In Edit
             ' mode that hides the field through the empty-text rule in the _Visible property.
             Return ServiceType_ServiceTypeLK?.WithdrawalEmailText
@@ -123,7 +123,7 @@ Partial Public Class ApplicationLineViewModel
     <VSEditor("tblServiceType", "WithdrawalRequestText", MaxLength:=4000)>
     Public ReadOnly Property ServiceType_WithdrawalRequestText As String
         Get
-            If Tortenix.Core.ViewModels.Bootstrapper.CheckIfApplicationIsInDesignMode Then Return "(WithdrawalRequestText Value)"
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return "(WithdrawalRequestText Value)"
             Return ServiceType_ServiceTypeLK?.WithdrawalRequestText
         End Get
     End Property
@@ -168,7 +168,7 @@ Partial Public Class ApplicationLineViewModel
         Get
             ' The design-mode value is False, so designer previews show the option as switched
             ' off.
-            If Tortenix.Core.ViewModels.Bootstrapper.CheckIfApplicationIsInDesignMode Then Return False
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return False
             Return ServiceType_ServiceTypeLK?.DirectPurchase
         End Get
     End Property
@@ -214,7 +214,7 @@ Partial Public Class ApplicationLineViewModel
     <VSEditor("tblServiceType", "UseOfferProcess")>
     Public ReadOnly Property ServiceType_UseOfferProcess As Boolean
         Get
-            If Tortenix.Core.ViewModels.Bootstrapper.CheckIfApplicationIsInDesignMode Then Return False
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return False
             Return ServiceType_ServiceTypeLK?.UseOfferProcess
         End Get
     End Property
@@ -252,7 +252,7 @@ Partial Public Class ApplicationLineViewModel
     <VSEditor("tblServiceType", "ProgressSchedules")>
     Public ReadOnly Property ServiceType_ProgressSchedules As Boolean
         Get
-            If Tortenix.Core.ViewModels.Bootstrapper.CheckIfApplicationIsInDesignMode Then Return False
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return False
             Return ServiceType_ServiceTypeLK?.ProgressSchedules
         End Get
     End Property
@@ -293,7 +293,7 @@ Partial Public Class ApplicationLineViewModel
     <VSEditor("tblServiceType", "ProgressPupils")>
     Public ReadOnly Property ServiceType_ProgressPupils As Boolean
         Get
-            If Tortenix.Core.ViewModels.Bootstrapper.CheckIfApplicationIsInDesignMode Then Return False
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return False
             Return ServiceType_ServiceTypeLK?.ProgressPupils
         End Get
     End Property
@@ -331,7 +331,7 @@ Partial Public Class ApplicationLineViewModel
     <VSEditor("tblServiceType", "ProgressPupilsAutomatically")>
     Public ReadOnly Property ServiceType_ProgressPupilsAutomatically As Boolean
         Get
-            If Tortenix.Core.ViewModels.Bootstrapper.CheckIfApplicationIsInDesignMode Then Return False
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return False
             Return ServiceType_ServiceTypeLK?.ProgressPupilsAutomatically
         End Get
     End Property
@@ -372,7 +372,7 @@ Partial Public Class ApplicationLineViewModel
         Get
             ' The design-mode placeholder is 1 rather than 0, so the Edit-mode rule below keeps
             ' the field visible in the designer.
-            If Tortenix.Core.ViewModels.Bootstrapper.CheckIfApplicationIsInDesignMode Then Return 1
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return 1
             Return ServiceType_ServiceTypeLK?.ProgressPupilsReminderPeriod
         End Get
     End Property
@@ -421,7 +421,7 @@ Partial Public Class ApplicationLineViewModel
     <VSEditor("tblServiceType", "ProgressPupilsTimeLimit")>
     Public ReadOnly Property ServiceType_ProgressPupilsTimeLimit As Byte
         Get
-            If Tortenix.Core.ViewModels.Bootstrapper.CheckIfApplicationIsInDesignMode Then Return 1
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return 1
             Return ServiceType_ServiceTypeLK?.ProgressPupilsTimeLimit
         End Get
     End Property
@@ -459,7 +459,7 @@ Partial Public Class ApplicationLineViewModel
     <VSEditor("tblServiceType", "ShowSLAsByTerm")>
     Public ReadOnly Property ServiceType_ShowSLAsByTerm As Boolean
         Get
-            If Tortenix.Core.ViewModels.Bootstrapper.CheckIfApplicationIsInDesignMode Then Return False
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return False
             Return ServiceType_ServiceTypeLK?.ShowSLAsByTerm
         End Get
     End Property
@@ -499,7 +499,7 @@ Partial Public Class ApplicationLineViewModel
         Get
             ' A design-mode value of 1 has only bit 1 set, so the formatted text in the designer
             ' reads "Start ASAP".
-            If Tortenix.Core.ViewModels.Bootstrapper.CheckIfApplicationIsInDesignMode Then Return 1
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return 1
             Return ServiceType_ServiceTypeLK?.StartDateOption
         End Get
     End Property
@@ -616,7 +616,7 @@ Partial Public Class ApplicationLineViewModel
     <VSEditor("tblServiceType", "StartDateOverrun")>
     Public ReadOnly Property ServiceType_StartDateOverrun As Byte
         Get
-            If Tortenix.Core.ViewModels.Bootstrapper.CheckIfApplicationIsInDesignMode Then Return 1
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return 1
             Return ServiceType_ServiceTypeLK?.StartDateOverrun
         End Get
     End Property
@@ -659,7 +659,7 @@ Partial Public Class ApplicationLineViewModel
         Get
             ' The design-mode code "T" formats as "Termly" and is not empty, so the field stays
             ' visible in the designer.
-            If Tortenix.Core.ViewModels.Bootstrapper.CheckIfApplicationIsInDesignMode Then Return "T"
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return "T"
             Return ServiceType_ServiceTypeLK?.InvoiceFrequency
         End Get
     End Property
@@ -755,7 +755,7 @@ Partial Public Class ApplicationLineViewModel
     <VSEditor("tblServiceType", "AutoSchedule")>
     Public ReadOnly Property ServiceType_AutoSchedule As Boolean
         Get
-            If Tortenix.Core.ViewModels.Bootstrapper.CheckIfApplicationIsInDesignMode Then Return False
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return False
             Return ServiceType_ServiceTypeLK?.AutoSchedule
         End Get
     End Property
@@ -797,7 +797,7 @@ Partial Public Class ApplicationLineViewModel
     <VSEditor("tblServiceType", "ProgressPupilsDiscountsReApply")>
     Public ReadOnly Property ServiceType_ProgressPupilsDiscountsReApply As Boolean
         Get
-            If Tortenix.Core.ViewModels.Bootstrapper.CheckIfApplicationIsInDesignMode Then Return False
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return False
             Return ServiceType_ServiceTypeLK?.ProgressPupilsDiscountsReApply
         End Get
     End Property
@@ -840,7 +840,7 @@ Partial Public Class ApplicationLineViewModel
     <VSEditor("tblServiceType", "IncludeTimeInOfferEmails")>
     Public ReadOnly Property ServiceType_IncludeTimeInOfferEmails As Boolean
         Get
-            If Tortenix.Core.ViewModels.Bootstrapper.CheckIfApplicationIsInDesignMode Then Return False
+            If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return False
             Return ServiceType_ServiceTypeLK?.IncludeTimeInOfferEmails
         End Get
     End Property

@@ -1,8 +1,8 @@
 Imports System.Data
 Imports Tortenix.Xperios.Models
-Imports TortenixCoreEnums = Tortenix.Xperios.Core.CoreEnumerations
+Imports TortenixCoreEnums = Tortenix.Xperios.Core.TortenixCoreEnums
 Imports TortenixCoreStrings = Tortenix.Xperios.Core.CoreStrings
-Imports ProxyHelper = Tortenix.Xperios.DataProxy.ProxyHelper
+Imports ProxyHelper = Tortenix.Xperios.Shared.DataProxy.ProxyHelper
 Imports SkiaSharp
 Imports Tortenix.Xperios.Core
 

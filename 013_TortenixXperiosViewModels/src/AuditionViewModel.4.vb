@@ -778,21 +778,21 @@ Partial Public Class AuditionViewModel
             If UserGetFormattedValue("AdditionalInformationForm_TortenixFormType", retVal) Then Return retVal
             'standard format
             Select Case AdditionalInformationForm_TortenixFormType
-                Case TortenixCoreEnums.TortenixFormTypeEnum.AuditionApplication
+                Case TortenixFormModel.TortenixFormTypeEnum.AuditionApplication
                     Return "Audition Application"
-                Case TortenixCoreEnums.TortenixFormTypeEnum.EventApplication
+                Case TortenixFormModel.TortenixFormTypeEnum.EventApplication
                     Return "Event Application"
-                Case TortenixCoreEnums.TortenixFormTypeEnum.ExamApplication
+                Case TortenixFormModel.TortenixFormTypeEnum.ExamApplication
                     Return "Exam Application"
-                Case TortenixCoreEnums.TortenixFormTypeEnum.GroupApplication
+                Case TortenixFormModel.TortenixFormTypeEnum.GroupApplication
                     Return "Group Application"
-                Case TortenixCoreEnums.TortenixFormTypeEnum.TuitionApplication
+                Case TortenixFormModel.TortenixFormTypeEnum.TuitionApplication
                     Return "Tuition Application"
-                Case TortenixCoreEnums.TortenixFormTypeEnum.HireApplication
+                Case TortenixFormModel.TortenixFormTypeEnum.HireApplication
                     Return "Hire Application"
-                Case TortenixCoreEnums.TortenixFormTypeEnum.RecordCard
+                Case TortenixFormModel.TortenixFormTypeEnum.RecordCard
                     Return "Record Card"
-                Case TortenixCoreEnums.TortenixFormTypeEnum.NoteOfInterest
+                Case TortenixFormModel.TortenixFormTypeEnum.NoteOfInterest
                     Return "Note Of Interest"
                 Case Else : Return ""
             End Select

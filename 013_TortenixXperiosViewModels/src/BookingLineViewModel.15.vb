@@ -23,7 +23,7 @@ Partial Public Class BookingLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' In table view an empty value hides the column. In every other view the
                     ' field shows even when empty.
-                    If Me.ViewMode = Enums.view_mode.ViewModeTable Then
+                    If Me.ViewMode = ViewModeEnum.ViewModeTable Then
                         If Me.ActivityRate_FreePeriods = "" Then
                             Return False
                         Else
@@ -318,7 +318,7 @@ Partial Public Class BookingLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Enums.view_mode.ViewModeTable Then
+                    If Me.ViewMode = ViewModeEnum.ViewModeTable Then
                         ' In table view this hides the column for a stored 0 discount and also
                         ' for a line with no linked rate, because both read as 0 here.
                         If Me.ActivityRate_DiscountIfPupilInCentreTuition = 0 Then
@@ -389,7 +389,7 @@ Partial Public Class BookingLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Enums.view_mode.ViewModeTable Then
+                    If Me.ViewMode = ViewModeEnum.ViewModeTable Then
                         If Me.ActivityRate_DiscountIfPupilInDirectSchoolTuition = 0 Then
                             Return False
                         Else
@@ -455,7 +455,7 @@ Partial Public Class BookingLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Enums.view_mode.ViewModeTable Then
+                    If Me.ViewMode = ViewModeEnum.ViewModeTable Then
                         If Me.ActivityRate_DiscountIfPupilInIndirectSchoolTuition = 0 Then
                             Return False
                         Else
@@ -521,7 +521,7 @@ Partial Public Class BookingLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Enums.view_mode.ViewModeTable Then
+                    If Me.ViewMode = ViewModeEnum.ViewModeTable Then
                         If Me.ActivityRate_DiscountIfPupilInGroup = 0 Then
                             Return False
                         Else
@@ -609,7 +609,7 @@ Partial Public Class BookingLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Enums.view_mode.ViewModeTable Then
+                    If Me.ViewMode = ViewModeEnum.ViewModeTable Then
                         ' This tests the raw code, not the display text. An unrecognised
                         ' non-empty code keeps the column visible in table view even though
                         ' its formatted value is blank.
@@ -796,7 +796,7 @@ Partial Public Class BookingLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Enums.view_mode.ViewModeTable Then
+                    If Me.ViewMode = ViewModeEnum.ViewModeTable Then
                         ' Comparing a Date with Nothing tests for Date.MinValue. The getter
                         ' returns that value when no audition slot is linked, so table view
                         ' hides the column for a missing slot.
@@ -949,7 +949,7 @@ Partial Public Class BookingLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Enums.view_mode.ViewModeTable Then
+                    If Me.ViewMode = ViewModeEnum.ViewModeTable Then
                         ' Here Nothing means 0, so a missing slot and a zero duration both
                         ' hide the column in table view.
                         If Me.AuditionTimeSlot_Duration = Nothing Then
@@ -1008,7 +1008,7 @@ Partial Public Class BookingLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Enums.view_mode.ViewModeTable Then
+                    If Me.ViewMode = ViewModeEnum.ViewModeTable Then
                         ' In Visual Basic, string equality with "" also matches Nothing. So in
                         ' table view a line with no first bursary is hidden, as is one whose
                         ' description is empty.
@@ -1098,7 +1098,7 @@ Partial Public Class BookingLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Enums.view_mode.ViewModeTable Then
+                    If Me.ViewMode = ViewModeEnum.ViewModeTable Then
                         ' As with the first bursary, this hides a missing second bursary and
                         ' an empty description alike.
                         If Me.Bursary2_BursaryDsc = "" Then

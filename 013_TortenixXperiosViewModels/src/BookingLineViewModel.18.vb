@@ -17,7 +17,7 @@ Partial Public Class BookingLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' Only view mode hides empty values. In edit mode an empty field stays
                     ' visible.
-                    If Me.ViewMode = Core.SpecialEnum.ENUM_VIEWMODE.View Then
+                    If Me.ViewMode = ViewModeEnum.View Then
                         ' Emptiness here is tested with Is Nothing only. Unlike the string fields,
                         ' which use = "", an empty string would not count as empty.
                         If Me.ServiceType_NoteOfInterestArea Is Nothing Then Return False
@@ -69,7 +69,7 @@ Partial Public Class BookingLineViewModel
                     ' A Boolean has no empty state, so this view-mode branch has nothing to test.
                     ' The flag is shown in view mode exactly as in edit mode, whether it is True
                     ' or False.
-                    If Me.ViewMode = Core.SpecialEnum.ENUM_VIEWMODE.View Then
+                    If Me.ViewMode = ViewModeEnum.View Then
                     End If
                     Return True
                 Case Else : Return False
@@ -138,7 +138,7 @@ Partial Public Class BookingLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Core.SpecialEnum.ENUM_VIEWMODE.View Then
+                    If Me.ViewMode = ViewModeEnum.View Then
                         ' In Visual Basic a string compared with "" is equal when it is Nothing as
                         ' well as when it is empty. So a blank code and a Nothing code both hide
                         ' the field in view mode. A code other than N, P or V is not empty, so the
@@ -239,7 +239,7 @@ Partial Public Class BookingLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Core.SpecialEnum.ENUM_VIEWMODE.View Then
+                    If Me.ViewMode = ViewModeEnum.View Then
                         ' Only an exact 0 hides the value in view mode. A small amount such as
                         ' 0.001 and a negative amount such as -5 both stay visible.
                         If Me.ServiceType_MultiActivityDiscountValue = 0.0 Then Return False
@@ -292,7 +292,7 @@ Partial Public Class BookingLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Core.SpecialEnum.ENUM_VIEWMODE.View Then
+                    If Me.ViewMode = ViewModeEnum.View Then
                         ' The rule matches the discount value: in view mode an adult discount of
                         ' exactly 0 hides the field, and any non-zero amount keeps it shown.
                         If Me.ServiceType_MultiActivityAdultDiscount = 0.0 Then Return False
@@ -334,7 +334,7 @@ Partial Public Class BookingLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Core.SpecialEnum.ENUM_VIEWMODE.View Then
+                    If Me.ViewMode = ViewModeEnum.View Then
                         ' MaxNo is an Integer, so comparing it with Nothing is the same as
                         ' comparing it with 0. In view mode a maximum of 0 hides the field. Any
                         ' other count, including a negative one, keeps it shown.
@@ -380,7 +380,7 @@ Partial Public Class BookingLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' A flag has no empty state, so with no user setting the e-mail switch is
                     ' shown in both view and edit mode.
-                    If Me.ViewMode = Core.SpecialEnum.ENUM_VIEWMODE.View Then
+                    If Me.ViewMode = ViewModeEnum.View Then
                     End If
                     Return True
                 Case Else : Return False
@@ -415,7 +415,7 @@ Partial Public Class BookingLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Core.SpecialEnum.ENUM_VIEWMODE.View Then
+                    If Me.ViewMode = ViewModeEnum.View Then
                     End If
                     Return True
                 Case Else : Return False
@@ -450,7 +450,7 @@ Partial Public Class BookingLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Core.SpecialEnum.ENUM_VIEWMODE.View Then
+                    If Me.ViewMode = ViewModeEnum.View Then
                     End If
                     Return True
                 Case Else : Return False
@@ -485,7 +485,7 @@ Partial Public Class BookingLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Core.SpecialEnum.ENUM_VIEWMODE.View Then
+                    If Me.ViewMode = ViewModeEnum.View Then
                     End If
                     Return True
                 Case Else : Return False
@@ -520,7 +520,7 @@ Partial Public Class BookingLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Core.SpecialEnum.ENUM_VIEWMODE.View Then
+                    If Me.ViewMode = ViewModeEnum.View Then
                     End If
                     Return True
                 Case Else : Return False
@@ -555,7 +555,7 @@ Partial Public Class BookingLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Core.SpecialEnum.ENUM_VIEWMODE.View Then
+                    If Me.ViewMode = ViewModeEnum.View Then
                         ' The Guid is nullable, so Is Nothing is the only empty case. Any Guid
                         ' that is present keeps the field visible in view mode.
                         If Me.ServiceType_ResourceServiceType Is Nothing Then Return False
@@ -596,7 +596,7 @@ Partial Public Class BookingLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Core.SpecialEnum.ENUM_VIEWMODE.View Then
+                    If Me.ViewMode = ViewModeEnum.View Then
                         ' Nothing and "" both count as empty in this comparison, so either hides
                         ' the text in view mode. Text made only of spaces is not empty and stays
                         ' visible.
@@ -636,7 +636,7 @@ Partial Public Class BookingLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Core.SpecialEnum.ENUM_VIEWMODE.View Then
+                    If Me.ViewMode = ViewModeEnum.View Then
                         ' Same emptiness rule as the other long texts: Nothing or "" hides the
                         ' field in view mode, while any other text shows it.
                         If Me.ServiceType_ApplicationText = "" Then Return False
@@ -675,7 +675,7 @@ Partial Public Class BookingLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Core.SpecialEnum.ENUM_VIEWMODE.View Then
+                    If Me.ViewMode = ViewModeEnum.View Then
                         If Me.ServiceType_AcceptedText = "" Then Return False
 
                     End If
@@ -712,7 +712,7 @@ Partial Public Class BookingLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Core.SpecialEnum.ENUM_VIEWMODE.View Then
+                    If Me.ViewMode = ViewModeEnum.View Then
                         If Me.ServiceType_OfferAcceptanceInfo = "" Then Return False
 
                     End If
@@ -749,7 +749,7 @@ Partial Public Class BookingLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Core.SpecialEnum.ENUM_VIEWMODE.View Then
+                    If Me.ViewMode = ViewModeEnum.View Then
                         If Me.ServiceType_WithdrawalEmailText = "" Then Return False
 
                     End If
@@ -786,7 +786,7 @@ Partial Public Class BookingLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Core.SpecialEnum.ENUM_VIEWMODE.View Then
+                    If Me.ViewMode = ViewModeEnum.View Then
                     End If
                     Return True
                 Case Else : Return False

@@ -321,7 +321,7 @@ Partial Public Class BookingLineViewModel
         Await LoadLookupsCompletedAsync()
 
         ' This is True even when some or all lookups failed.
-        LoadLookupsAsync = True
+        Return True
     End Function
 
 #End Region

@@ -580,21 +580,21 @@ Partial Public Class BookingPupilViewModel
         ' Each Case returns from the getter, so strFormatted is only returned when the user
         ' format was found.
         Select Case Contact2ID_ContactCategory
-          Case TortenixEnums.ContactCategoryEnum.None : Return "None"
-          Case TortenixEnums.ContactCategoryEnum.User : Return "User"
-          Case TortenixEnums.ContactCategoryEnum.XperiosTeacher : Return "XperiosTeacher"
-          Case TortenixEnums.ContactCategoryEnum.Prospect : Return "Prospect"
-          Case TortenixEnums.ContactCategoryEnum.Centre : Return "Centre"
-          Case TortenixEnums.ContactCategoryEnum.Repairer : Return "Repairer"
-          Case TortenixEnums.ContactCategoryEnum.Debtor : Return "Debtor"
-          Case TortenixEnums.ContactCategoryEnum.ParentGuardian : Return "ParentGuardian"
-          Case TortenixEnums.ContactCategoryEnum.Teacher : Return "Teacher"
-          Case TortenixEnums.ContactCategoryEnum.XperiosCustomer : Return "XperiosCustomer"
-          Case TortenixEnums.ContactCategoryEnum.Creditor : Return "Creditor"
-          Case TortenixEnums.ContactCategoryEnum.Pupil : Return "Pupil"
-          Case TortenixEnums.ContactCategoryEnum.Booker : Return "Booker"
-          Case TortenixEnums.ContactCategoryEnum.School : Return "School"
-          Case TortenixEnums.ContactCategoryEnum.XperiosUser : Return "XperiosUser"
+          Case ContactModel.ContactCategoryEnum.None : Return "None"
+          Case ContactModel.ContactCategoryEnum.User : Return "User"
+          Case ContactModel.ContactCategoryEnum.XperiosTeacher : Return "XperiosTeacher"
+          Case ContactModel.ContactCategoryEnum.Prospect : Return "Prospect"
+          Case ContactModel.ContactCategoryEnum.Centre : Return "Centre"
+          Case ContactModel.ContactCategoryEnum.Repairer : Return "Repairer"
+          Case ContactModel.ContactCategoryEnum.Debtor : Return "Debtor"
+          Case ContactModel.ContactCategoryEnum.ParentGuardian : Return "ParentGuardian"
+          Case ContactModel.ContactCategoryEnum.Teacher : Return "Teacher"
+          Case ContactModel.ContactCategoryEnum.XperiosCustomer : Return "XperiosCustomer"
+          Case ContactModel.ContactCategoryEnum.Creditor : Return "Creditor"
+          Case ContactModel.ContactCategoryEnum.Pupil : Return "Pupil"
+          Case ContactModel.ContactCategoryEnum.Booker : Return "Booker"
+          Case ContactModel.ContactCategoryEnum.School : Return "School"
+          Case ContactModel.ContactCategoryEnum.XperiosUser : Return "XperiosUser"
           ' Any integer that matches none of the listed members shows as an empty string.
           Case Else : Return "" ' Not a valid Value ?
         End Select

@@ -49,7 +49,7 @@ Partial Public Class BookingPupilViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Bootstrapper.DocumentViewModes.View
+                        Case ViewModeEnum.View
                             ' A TeacherArea of Nothing, which includes the case where
                             ' Contact2ID_ContactLK is Nothing, hides the field in View mode.
                             If Contact2ID_TeacherArea Is Nothing Then Return False Else Return True
@@ -89,7 +89,7 @@ Partial Public Class BookingPupilViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Bootstrapper.DocumentViewModes.View
+                        Case ViewModeEnum.View
                             ' In Visual Basic a Nothing string compares equal to "", so a school
                             ' name that is Nothing because Contact2ID_ContactLK is Nothing hides
                             ' the field in View mode, just as an empty name does.
@@ -132,7 +132,7 @@ Partial Public Class BookingPupilViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Bootstrapper.DocumentViewModes.View
+                        Case ViewModeEnum.View
                             ' An empty or Nothing gender description hides this field in View
                             ' mode. Edit modes show it regardless.
                             If Gender_GenderDsc = "" Then Return False Else Return True
@@ -210,7 +210,7 @@ Partial Public Class BookingPupilViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Bootstrapper.DocumentViewModes.View
+                        Case ViewModeEnum.View
                             ' Same View-mode rule as the other text fields: no pronoun means the
                             ' field is hidden.
                             If Gender_Pronoun = "" Then Return False Else Return True
@@ -282,7 +282,7 @@ Partial Public Class BookingPupilViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Bootstrapper.DocumentViewModes.View
+                        Case ViewModeEnum.View
                             ' An empty or Nothing form description hides the field in View mode.
                             If MedicalInformationForm_TortenixFormDsc = "" Then Return False Else Return True
                         Case Else
@@ -347,7 +347,7 @@ Partial Public Class BookingPupilViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Bootstrapper.DocumentViewModes.View
+                        Case ViewModeEnum.View
                             ' Type 0 has no text in the Formatted mapping and is treated as empty
                             ' here, so it hides the field in View mode.
                             If MedicalInformationForm_TortenixFormType = 0 Then Return False Else Return True

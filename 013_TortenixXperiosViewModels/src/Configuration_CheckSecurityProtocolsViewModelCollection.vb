@@ -61,7 +61,7 @@ Public Class Configuration_CheckSecurityProtocolsViewModelCollection
 
         Await LoadListAsync(_ServerReply)
 
-        GetItemsAsync = _ServerReply
+        Return _ServerReply
     End Function
 
     Private Async Function LoadListAsync(ServerReply As Tortenix.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.Configuration_CheckSecurityProtocolsModel)) As System.Threading.Tasks.Task

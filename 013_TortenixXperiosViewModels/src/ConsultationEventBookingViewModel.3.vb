@@ -716,35 +716,35 @@ Partial Public Class ConsultationEventBookingViewModel
                 ' Each known member maps to its fixed English name, which is not passed
                 ' through XperiosLanguage. Any number outside the listed members gives "".
                 Select Case ContactID_ContactCategory
-                    Case TortenixCoreEnums.ContactCategoryEnum.None
+                    Case ContactModel.ContactCategoryEnum.None
                         sFmt = "None"
-                    Case TortenixCoreEnums.ContactCategoryEnum.User
+                    Case ContactModel.ContactCategoryEnum.User
                         sFmt = "User"
-                    Case TortenixCoreEnums.ContactCategoryEnum.XperiosTeacher
+                    Case ContactModel.ContactCategoryEnum.XperiosTeacher
                         sFmt = "XperiosTeacher"
-                    Case TortenixCoreEnums.ContactCategoryEnum.Prospect
+                    Case ContactModel.ContactCategoryEnum.Prospect
                         sFmt = "Prospect"
-                    Case TortenixCoreEnums.ContactCategoryEnum.Centre
+                    Case ContactModel.ContactCategoryEnum.Centre
                         sFmt = "Centre"
-                    Case TortenixCoreEnums.ContactCategoryEnum.Repairer
+                    Case ContactModel.ContactCategoryEnum.Repairer
                         sFmt = "Repairer"
-                    Case TortenixCoreEnums.ContactCategoryEnum.Debtor
+                    Case ContactModel.ContactCategoryEnum.Debtor
                         sFmt = "Debtor"
-                    Case TortenixCoreEnums.ContactCategoryEnum.ParentGuardian
+                    Case ContactModel.ContactCategoryEnum.ParentGuardian
                         sFmt = "ParentGuardian"
-                    Case TortenixCoreEnums.ContactCategoryEnum.Teacher
+                    Case ContactModel.ContactCategoryEnum.Teacher
                         sFmt = "Teacher"
-                    Case TortenixCoreEnums.ContactCategoryEnum.XperiosCustomer
+                    Case ContactModel.ContactCategoryEnum.XperiosCustomer
                         sFmt = "XperiosCustomer"
-                    Case TortenixCoreEnums.ContactCategoryEnum.Creditor
+                    Case ContactModel.ContactCategoryEnum.Creditor
                         sFmt = "Creditor"
-                    Case TortenixCoreEnums.ContactCategoryEnum.Pupil
+                    Case ContactModel.ContactCategoryEnum.Pupil
                         sFmt = "Pupil"
-                    Case TortenixCoreEnums.ContactCategoryEnum.Booker
+                    Case ContactModel.ContactCategoryEnum.Booker
                         sFmt = "Booker"
-                    Case TortenixCoreEnums.ContactCategoryEnum.School
+                    Case ContactModel.ContactCategoryEnum.School
                         sFmt = "School"
-                    Case TortenixCoreEnums.ContactCategoryEnum.XperiosUser
+                    Case ContactModel.ContactCategoryEnum.XperiosUser
                         sFmt = "XperiosUser"
                     ' An unlisted number gives "" rather than the raw number.
                     Case Else
@@ -777,7 +777,7 @@ Partial Public Class ConsultationEventBookingViewModel
                     If ViewMode = TortenixCoreEnums.ViewMode.Browse Then
                         ' A category of None counts as empty, so it is hidden while browsing.
                         ' Every other value, known or not, shows the field.
-                        If ContactID_ContactCategory = TortenixCoreEnums.ContactCategoryEnum.None Then
+                        If ContactID_ContactCategory = ContactModel.ContactCategoryEnum.None Then
                             Return False
                         Else
                             Return True

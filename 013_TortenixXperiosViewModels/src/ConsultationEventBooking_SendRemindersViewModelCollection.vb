@@ -89,7 +89,7 @@ Public Class ConsultationEventBooking_SendRemindersViewModelCollection
         Await LoadListAsync(ServerReply)
 
         ' Return the serverreply
-        GetItemsAsync = ServerReply
+        Return ServerReply
 
     End Function
 

@@ -48,7 +48,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
                 ' Only when the hook gives no answer does the built-in rule apply.
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
-                    If Me.ViewMode = Xperios.Core.FormViewMode.AddNewItem Then
+                    If Me.ViewMode = ViewModeEnum.AddNewItem Then
 
                         ' Blank-hiding applies only in add mode. When viewing or editing, the
                         ' field stays visible even if the school has no value.
@@ -104,7 +104,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
 
                     ' No blank test is made here, unlike the nullable lookups. In add mode
                     ' this field stays visible even before a school is linked.
-                    If Me.ViewMode = Xperios.Core.FormViewMode.AddNewItem Then
+                    If Me.ViewMode = ViewModeEnum.AddNewItem Then
 
                     End If
 
@@ -148,7 +148,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
-                    If Me.ViewMode = Xperios.Core.FormViewMode.AddNewItem Then
+                    If Me.ViewMode = ViewModeEnum.AddNewItem Then
 
                         ' As with Area, a new record with no school linked, or a school with
                         ' no funding, hides this field.
@@ -200,7 +200,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
-                    If Me.ViewMode = Xperios.Core.FormViewMode.AddNewItem Then
+                    If Me.ViewMode = ViewModeEnum.AddNewItem Then
 
                         ' As with Area, Nothing here hides the field in add mode only.
                         If SchoolID_LocalAuthority Is Nothing Then
@@ -251,7 +251,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
-                    If Me.ViewMode = Xperios.Core.FormViewMode.AddNewItem Then
+                    If Me.ViewMode = ViewModeEnum.AddNewItem Then
 
                         ' As with Area, Nothing here hides the field in add mode only.
                         If SchoolID_Ward Is Nothing Then
@@ -302,7 +302,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
-                    If Me.ViewMode = Xperios.Core.FormViewMode.AddNewItem Then
+                    If Me.ViewMode = ViewModeEnum.AddNewItem Then
 
                         ' As with Area, Nothing here hides the field in add mode only.
                         If SchoolID_SchoolCategory Is Nothing Then
@@ -387,7 +387,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
 
                     ' No blank test is made for this byte field, so it is shown in add mode
                     ' whenever the user hook leaves visibility unspecified.
-                    If Me.ViewMode = Xperios.Core.FormViewMode.AddNewItem Then
+                    If Me.ViewMode = ViewModeEnum.AddNewItem Then
 
                     End If
 
@@ -478,7 +478,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
 
                     ' This add-mode branch has no test, so the default result is visible
                     ' whatever the view mode.
-                    If Me.ViewMode = Xperios.Core.FormViewMode.AddNewItem Then
+                    If Me.ViewMode = ViewModeEnum.AddNewItem Then
 
                     End If
 
@@ -528,7 +528,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
-                    If Me.ViewMode = Xperios.Core.FormViewMode.AddNewItem Then
+                    If Me.ViewMode = ViewModeEnum.AddNewItem Then
                         ' VB compares strings with Nothing as if it were "", so this test
                         ' hides the field both when the linked school has an empty value and
                         ' when no school is linked at all.
@@ -576,7 +576,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
-                    If Me.ViewMode = Xperios.Core.FormViewMode.AddNewItem Then
+                    If Me.ViewMode = ViewModeEnum.AddNewItem Then
                         ' As with AddressLine1, an empty value or no linked school hides this
                         ' field in add mode.
                         If SchoolID_AddressLine2 = "" Then
@@ -623,7 +623,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
-                    If Me.ViewMode = Xperios.Core.FormViewMode.AddNewItem Then
+                    If Me.ViewMode = ViewModeEnum.AddNewItem Then
                         ' As with AddressLine1, an empty value or no linked school hides this
                         ' field in add mode.
                         If SchoolID_Town = "" Then
@@ -670,7 +670,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
-                    If Me.ViewMode = Xperios.Core.FormViewMode.AddNewItem Then
+                    If Me.ViewMode = ViewModeEnum.AddNewItem Then
                         ' As with AddressLine1, an empty value or no linked school hides this
                         ' field in add mode.
                         If SchoolID_County = "" Then
@@ -720,7 +720,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
-                    If Me.ViewMode = Xperios.Core.FormViewMode.AddNewItem Then
+                    If Me.ViewMode = ViewModeEnum.AddNewItem Then
                         ' As with AddressLine1, an empty value or no linked school hides this
                         ' field in add mode.
                         If SchoolID_PostCode = "" Then
@@ -767,7 +767,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
-                    If Me.ViewMode = Xperios.Core.FormViewMode.AddNewItem Then
+                    If Me.ViewMode = ViewModeEnum.AddNewItem Then
                         ' As with AddressLine1, an empty value or no linked school hides this
                         ' field in add mode.
                         If SchoolID_Email = "" Then
@@ -814,7 +814,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
-                    If Me.ViewMode = Xperios.Core.FormViewMode.AddNewItem Then
+                    If Me.ViewMode = ViewModeEnum.AddNewItem Then
                         ' As with AddressLine1, an empty value or no linked school hides this
                         ' field in add mode.
                         If SchoolID_LandLine1 = "" Then
@@ -864,7 +864,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
-                    If Me.ViewMode = Xperios.Core.FormViewMode.AddNewItem Then
+                    If Me.ViewMode = ViewModeEnum.AddNewItem Then
                         ' As with AddressLine1, an empty value or no linked school hides this
                         ' field in add mode.
                         If SchoolID_WebSiteURL = "" Then
@@ -914,7 +914,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
-                    If Me.ViewMode = Xperios.Core.FormViewMode.AddNewItem Then
+                    If Me.ViewMode = ViewModeEnum.AddNewItem Then
                         ' As with AddressLine1, an empty value or no linked school hides this
                         ' field in add mode.
                         If SchoolID_SchoolTypeDsc = "" Then
@@ -963,7 +963,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
-                    If Me.ViewMode = Xperios.Core.FormViewMode.AddNewItem Then
+                    If Me.ViewMode = ViewModeEnum.AddNewItem Then
                         ' As with AddressLine1, an empty value or no linked school hides this
                         ' field in add mode.
                         If SchoolID_SchoolCategoryDsc = "" Then
@@ -1012,7 +1012,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
-                    If Me.ViewMode = Xperios.Core.FormViewMode.AddNewItem Then
+                    If Me.ViewMode = ViewModeEnum.AddNewItem Then
                         ' As with AddressLine1, an empty value or no linked school hides this
                         ' field in add mode.
                         If SchoolID_FundingDsc = "" Then

@@ -173,7 +173,7 @@ Public Class ConsultationEventSessionViewModelCollection
             ' On failure, the error is returned and the current list item is left unchanged.
             If objModelreply.Success = False Then
                 objReply.SetError(objModelreply.ErrorContext)
-                GetLookupItemAsync = objReply
+                Return objReply
                 Exit Function
             End If
 
@@ -194,7 +194,7 @@ Public Class ConsultationEventSessionViewModelCollection
         Using svrProxy As New ConsultationEventSessionProxy(UseMaster)
             Dim objReply = Await svrProxy.ConsultationEventSessionLookupAsync(Predicate)
             If objReply.Success = False Then
-                GetLookupListAsync = objReply.ToServerReplyContext()
+                Return objReply.ToServerReplyContext()
                 Exit Function
             End If
             For Each objModel In objReply.ModelList
@@ -203,7 +203,7 @@ Public Class ConsultationEventSessionViewModelCollection
             Next
         End Using
         RefreshCollectionList(SetCurrentRecordEnum.False)
-        GetLookupListAsync = New ServerReplyContext
+        Return New ServerReplyContext
     End Function
 
 
@@ -216,7 +216,7 @@ Public Class ConsultationEventSessionViewModelCollection
         Using svrProxy As New ConsultationEventSessionProxy(UseMaster)
             Dim objReply = Await svrProxy.ConsultationEventSessionLookupByConsultationEventAsync(ConsultationEvent)
             If objReply.Success = False Then
-                GetLookupByConsultationEventAsync = objReply.ToServerReplyContext()
+                Return objReply.ToServerReplyContext()
                 Exit Function
             End If
             For Each objModel In objReply.ModelList
@@ -228,7 +228,7 @@ Public Class ConsultationEventSessionViewModelCollection
                 Dim objConsultationEventSession As New ConsultationEventSessionViewModel(Me, True, LKConsultationEventSessionViewModel:=New LKConsultationEventSessionViewModel With {.LKConsultationEventSessionModel = objModel})
                 Await objConsultationEventSession.InitialiseDataloadAsync()
             Next
-            GetLookupByConsultationEventAsync = New ServerReplyContext
+            Return New ServerReplyContext
             Exit Function
         End Using
     End Function
@@ -242,7 +242,7 @@ Public Class ConsultationEventSessionViewModelCollection
         Using svrProxy As New ConsultationEventSessionProxy(UseMaster)
             Dim objReply = Await svrProxy.ConsultationEventSessionLookupByTeacherIDAsync(TeacherID)
             If objReply.Success = False Then
-                GetLookupByTeacherIDAsync = objReply.ToServerReplyContext()
+                Return objReply.ToServerReplyContext()
                 Exit Function
             End If
             For Each objModel In objReply.ModelList
@@ -253,7 +253,7 @@ Public Class ConsultationEventSessionViewModelCollection
                 Dim objConsultationEventSession As New ConsultationEventSessionViewModel(Me, True, LKConsultationEventSessionViewModel:=New LKConsultationEventSessionViewModel With {.LKConsultationEventSessionModel = objModel})
                 Await objConsultationEventSession.InitialiseDataloadAsync()
             Next
-            GetLookupByTeacherIDAsync = New ServerReplyContext
+            Return New ServerReplyContext
             Exit Function
         End Using
     End Function
@@ -264,7 +264,7 @@ Public Class ConsultationEventSessionViewModelCollection
         ' A successful reply without a model is treated like a failure. In both cases the
         ' existing list is kept, because VmList is only cleared after this check.
         If objReply.Success = False OrElse objReply.Model Is Nothing Then
-            GetItemAsync = objReply
+            Return objReply
             Exit Function
         End If
 
@@ -280,7 +280,7 @@ Public Class ConsultationEventSessionViewModelCollection
 
         RaisePropertyChanged("VmList")
         RaisePropertyChanged("VmFilteredList")
-        GetItemAsync = objReply
+        Return objReply
     End Function
 
     Public Async Function GetListAsync(Offset As Integer, Take As Integer) As Task(Of ServerReplyContext)
@@ -290,7 +290,7 @@ Public Class ConsultationEventSessionViewModelCollection
             ' Offset = 0 acts as ClearList. For example, with Take 50, offset 0 replaces the
             ' list and offset 50 appends the next 50 items.
             Await LoadListAsync(objReply, Offset = 0)
-            GetListAsync = objReply.ToServerReplyContext
+            Return objReply.ToServerReplyContext
             Exit Function
         End Using
     End Function
@@ -309,7 +309,7 @@ Public Class ConsultationEventSessionViewModelCollection
             LookupsLoaded = Await LoadLookupsAsync()
         End If
 
-        GetItemsByConsultationEventAsync = objServerReply
+        Return objServerReply
 
     End Function
 
@@ -323,7 +323,7 @@ Public Class ConsultationEventSessionViewModelCollection
             LookupsLoaded = Await LoadLookupsAsync()
         End If
 
-        GetItemsByTeacherIDAsync = objReply
+        Return objReply
 
     End Function
     ''' <summary>
@@ -380,7 +380,7 @@ Public Class ConsultationEventSessionViewModelCollection
             ' This hook runs for every item, including unchanged ones.
             objReply = Await objConsultationEventSession.BeforeUpdateProcessUserCodeAsync
             If objReply.Success = False Then
-                UpdateListAsync = objReply
+                Return objReply
                 Exit Function
             End If
         Next
@@ -390,7 +390,7 @@ Public Class ConsultationEventSessionViewModelCollection
         For Each objConsultationEventSession In VmList.Where(Function(x) x.ItemModelBase?.IsUpdateRequired(ObjectStateAction) = True)
             objReply = Await objConsultationEventSession.BeforeUpdateUserCodeAsync
             If objReply.Success = False Then
-                UpdateListAsync = objReply
+                Return objReply
                 Exit Function
             End If
         Next
@@ -400,7 +400,7 @@ Public Class ConsultationEventSessionViewModelCollection
         If lstModels.Count > 0 Then
             objReply = Await svrProxy.UpdateConsultationEventSessionModelListAsync(lstModels)
             If objReply.Success = False Then
-                UpdateListAsync = objReply
+                Return objReply
                 Exit Function
             End If
 
@@ -415,7 +415,7 @@ Public Class ConsultationEventSessionViewModelCollection
                     End If
                 Next
             Else
-                UpdateListAsync = objReply
+                Return objReply
                 Exit Function
             End If
 
@@ -444,7 +444,7 @@ Public Class ConsultationEventSessionViewModelCollection
             If lstUpdateList.Count > 0 Then
                 objReply = Await svrProxy.UpdateConsultationEventSessionListToSyncAsync(True, lstUpdateList)
                 If objReply.Success = False Then
-                    UpdateListAsync = objReply
+                    Return objReply
                     Exit Function
                 End If
             End If
@@ -452,7 +452,7 @@ Public Class ConsultationEventSessionViewModelCollection
             If lstIDList.Count > 0 Then
                 objReply = Await svrProxy.DeleteConsultationEventSessionListToSyncAsync(True, lstIDList)
                 If objReply.Success = False Then
-                    UpdateListAsync = objReply
+                    Return objReply
                     Exit Function
                 End If
             End If
@@ -460,7 +460,7 @@ Public Class ConsultationEventSessionViewModelCollection
             For Each objConsultationEventSession In VmList.Where(Function(x) x.ItemModelBase?.WasAddedOrModifiedOrDeleted = True)
                 objReply = Await objConsultationEventSession.AfterUpdateUserCodeAsync
                 If objReply.Success = False Then
-                    UpdateListAsync = objReply
+                    Return objReply
                     Exit Function
                 End If
             Next
@@ -478,7 +478,7 @@ Public Class ConsultationEventSessionViewModelCollection
                 ' Only the failing item has Modified cleared. The items after it do not run
                 ' their hook.
                 objConsultationEventSession.Modified = False
-                UpdateListAsync = objReply
+                Return objReply
                 Exit Function
             End If
         Next
@@ -493,7 +493,7 @@ Public Class ConsultationEventSessionViewModelCollection
             End If
         Next
 
-        UpdateListAsync = objReply
+        Return objReply
     End Function
 #End Region
 
@@ -524,7 +524,7 @@ Public Class ConsultationEventSessionViewModelCollection
             End If
             LookupsLoaded = True
         End If
-        LoadLookupsAsync = True
+        Return True
     End Function
 
 #End Region

@@ -95,7 +95,7 @@ Public Class ConsultationEventSession_SelectBookingDataViewModel
             ' the field name with the English text as fallback. When it returns True, the text it
             ' filled into UserLabelDsc is returned.
             If UserGetLabelDsc("BookingTuitionApplicant", UserLabelDsc) = False Then
-                Return XperiosShared.ViewModels.XperiosLanguage.GetLanguageString("BookingTuitionApplicant", "Booking Tuition Applicant")
+                Return XperiosLanguage.GetLanguageString("BookingTuitionApplicant", "Booking Tuition Applicant")
             End If
             Return UserLabelDsc
         End Get
@@ -183,7 +183,7 @@ Public Class ConsultationEventSession_SelectBookingDataViewModel
         Get
             Dim UserLabelDsc As String = ""
             If UserGetLabelDsc("ConsultationEvent", UserLabelDsc) = False Then
-                Return XperiosShared.ViewModels.XperiosLanguage.GetLanguageString("ConsultationEvent", "Consultation Event")
+                Return XperiosLanguage.GetLanguageString("ConsultationEvent", "Consultation Event")
             End If
             Return UserLabelDsc
         End Get
@@ -250,7 +250,7 @@ Public Class ConsultationEventSession_SelectBookingDataViewModel
         Get
             Dim UserLabelDsc As String = ""
             If UserGetLabelDsc("ConsultationEventBooking", UserLabelDsc) = False Then
-                Return XperiosShared.ViewModels.XperiosLanguage.GetLanguageString("ConsultationEventBooking", "Consultation Event Booking")
+                Return XperiosLanguage.GetLanguageString("ConsultationEventBooking", "Consultation Event Booking")
             End If
             Return UserLabelDsc
         End Get
@@ -332,7 +332,7 @@ Public Class ConsultationEventSession_SelectBookingDataViewModel
                 ' The default label text is the same as ConsultationEvent_Label's. Both fields
                 ' show "Consultation Event" unless a user label or a language string tells them
                 ' apart.
-                Return XperiosShared.ViewModels.XperiosLanguage.GetLanguageString("ConsultationEventDsc", "Consultation Event")
+                Return XperiosLanguage.GetLanguageString("ConsultationEventDsc", "Consultation Event")
             End If
             Return UserLabelDsc
         End Get
@@ -394,7 +394,7 @@ Public Class ConsultationEventSession_SelectBookingDataViewModel
         Get
             Dim UserLabelDsc As String = ""
             If UserGetLabelDsc("ConsultationEventSession", UserLabelDsc) = False Then
-                Return XperiosShared.ViewModels.XperiosLanguage.GetLanguageString("ConsultationEventSession", "Consultation Event Session")
+                Return XperiosLanguage.GetLanguageString("ConsultationEventSession", "Consultation Event Session")
             End If
             Return UserLabelDsc
         End Get
@@ -461,7 +461,7 @@ Public Class ConsultationEventSession_SelectBookingDataViewModel
         Get
             Dim UserLabelDsc As String = ""
             If UserGetLabelDsc("ContactID", UserLabelDsc) = False Then
-                Return XperiosShared.ViewModels.XperiosLanguage.GetLanguageString("ContactID", "Contact ID")
+                Return XperiosLanguage.GetLanguageString("ContactID", "Contact ID")
             End If
             Return UserLabelDsc
         End Get
@@ -564,7 +564,7 @@ Public Class ConsultationEventSession_SelectBookingDataViewModel
         Get
             Dim UserLabelDsc As String = ""
             If UserGetLabelDsc("DateBooked", UserLabelDsc) = False Then
-                Return XperiosShared.ViewModels.XperiosLanguage.GetLanguageString("DateBooked", "Date Booked")
+                Return XperiosLanguage.GetLanguageString("DateBooked", "Date Booked")
             End If
             Return UserLabelDsc
         End Get
@@ -654,7 +654,7 @@ Public Class ConsultationEventSession_SelectBookingDataViewModel
         Get
             Dim UserLabelDsc As String = ""
             If UserGetLabelDsc("DiaryID", UserLabelDsc) = False Then
-                Return XperiosShared.ViewModels.XperiosLanguage.GetLanguageString("DiaryID", "Diary ID")
+                Return XperiosLanguage.GetLanguageString("DiaryID", "Diary ID")
             End If
             Return UserLabelDsc
         End Get
@@ -743,7 +743,7 @@ Public Class ConsultationEventSession_SelectBookingDataViewModel
         Get
             Dim UserLabelDsc As String = ""
             If UserGetLabelDsc("FromDate", UserLabelDsc) = False Then
-                Return XperiosShared.ViewModels.XperiosLanguage.GetLanguageString("FromDate", "From Date")
+                Return XperiosLanguage.GetLanguageString("FromDate", "From Date")
             End If
             Return UserLabelDsc
         End Get
@@ -807,7 +807,7 @@ Public Class ConsultationEventSession_SelectBookingDataViewModel
         Get
             Dim UserLabelDsc As String = ""
             If UserGetLabelDsc("GapDuration", UserLabelDsc) = False Then
-                Return XperiosShared.ViewModels.XperiosLanguage.GetLanguageString("GapDuration", "Gap Duration")
+                Return XperiosLanguage.GetLanguageString("GapDuration", "Gap Duration")
             End If
             Return UserLabelDsc
         End Get
@@ -881,7 +881,7 @@ Public Class ConsultationEventSession_SelectBookingDataViewModel
         Get
             Dim UserLabelDsc As String = ""
             If UserGetLabelDsc("PupilFirstName", UserLabelDsc) = False Then
-                Return XperiosShared.ViewModels.XperiosLanguage.GetLanguageString("PupilFirstName", "Pupil First Name")
+                Return XperiosLanguage.GetLanguageString("PupilFirstName", "Pupil First Name")
             End If
             Return UserLabelDsc
         End Get
@@ -953,7 +953,7 @@ Public Class ConsultationEventSession_SelectBookingDataViewModel
         Get
             Dim UserLabelDsc As String = ""
             If UserGetLabelDsc("PupilLastName", UserLabelDsc) = False Then
-                Return XperiosShared.ViewModels.XperiosLanguage.GetLanguageString("PupilLastName", "Pupil Last Name")
+                Return XperiosLanguage.GetLanguageString("PupilLastName", "Pupil Last Name")
             End If
             Return UserLabelDsc
         End Get
@@ -1028,7 +1028,7 @@ Public Class ConsultationEventSession_SelectBookingDataViewModel
         Get
             Dim UserLabelDsc As String = ""
             If UserGetLabelDsc("SessionFromDate", UserLabelDsc) = False Then
-                Return XperiosShared.ViewModels.XperiosLanguage.GetLanguageString("SessionFromDate", "Session From Date")
+                Return XperiosLanguage.GetLanguageString("SessionFromDate", "Session From Date")
             End If
             Return UserLabelDsc
         End Get
@@ -1101,7 +1101,7 @@ Public Class ConsultationEventSession_SelectBookingDataViewModel
         Get
             Dim UserLabelDsc As String = ""
             If UserGetLabelDsc("SessionNo", UserLabelDsc) = False Then
-                Return XperiosShared.ViewModels.XperiosLanguage.GetLanguageString("SessionNo", "Session No")
+                Return XperiosLanguage.GetLanguageString("SessionNo", "Session No")
             End If
             Return UserLabelDsc
         End Get
@@ -1189,7 +1189,7 @@ Public Class ConsultationEventSession_SelectBookingDataViewModel
         Get
             Dim UserLabelDsc As String = ""
             If UserGetLabelDsc("SessionToDate", UserLabelDsc) = False Then
-                Return XperiosShared.ViewModels.XperiosLanguage.GetLanguageString("SessionToDate", "Session To Date")
+                Return XperiosLanguage.GetLanguageString("SessionToDate", "Session To Date")
             End If
             Return UserLabelDsc
         End Get
@@ -1276,7 +1276,7 @@ Public Class ConsultationEventSession_SelectBookingDataViewModel
         Get
             Dim UserLabelDsc As String = ""
             If UserGetLabelDsc("StartDateTime", UserLabelDsc) = False Then
-                Return XperiosShared.ViewModels.XperiosLanguage.GetLanguageString("StartDateTime", "Start Date Time")
+                Return XperiosLanguage.GetLanguageString("StartDateTime", "Start Date Time")
             End If
             Return UserLabelDsc
         End Get
@@ -1361,7 +1361,7 @@ Public Class ConsultationEventSession_SelectBookingDataViewModel
         Get
             Dim UserLabelDsc As String = ""
             If UserGetLabelDsc("TeacherFirstName", UserLabelDsc) = False Then
-                Return XperiosShared.ViewModels.XperiosLanguage.GetLanguageString("TeacherFirstName", "Teacher First Name")
+                Return XperiosLanguage.GetLanguageString("TeacherFirstName", "Teacher First Name")
             End If
             Return UserLabelDsc
         End Get
@@ -1424,7 +1424,7 @@ Public Class ConsultationEventSession_SelectBookingDataViewModel
         Get
             Dim UserLabelDsc As String = ""
             If UserGetLabelDsc("TeacherID", UserLabelDsc) = False Then
-                Return XperiosShared.ViewModels.XperiosLanguage.GetLanguageString("TeacherID", "Teacher ID")
+                Return XperiosLanguage.GetLanguageString("TeacherID", "Teacher ID")
             End If
             Return UserLabelDsc
         End Get
@@ -1489,7 +1489,7 @@ Public Class ConsultationEventSession_SelectBookingDataViewModel
         Get
             Dim UserLabelDsc As String = ""
             If UserGetLabelDsc("TeacherLastName", UserLabelDsc) = False Then
-                Return XperiosShared.ViewModels.XperiosLanguage.GetLanguageString("TeacherLastName", "Teacher Last Name")
+                Return XperiosLanguage.GetLanguageString("TeacherLastName", "Teacher Last Name")
             End If
             Return UserLabelDsc
         End Get
@@ -1550,7 +1550,7 @@ Public Class ConsultationEventSession_SelectBookingDataViewModel
         Get
             Dim UserLabelDsc As String = ""
             If UserGetLabelDsc("TimeSlotDuration", UserLabelDsc) = False Then
-                Return XperiosShared.ViewModels.XperiosLanguage.GetLanguageString("TimeSlotDuration", "Time Slot Duration")
+                Return XperiosLanguage.GetLanguageString("TimeSlotDuration", "Time Slot Duration")
             End If
             Return UserLabelDsc
         End Get
@@ -1627,7 +1627,7 @@ Public Class ConsultationEventSession_SelectBookingDataViewModel
         Get
             Dim UserLabelDsc As String = ""
             If UserGetLabelDsc("ToDate", UserLabelDsc) = False Then
-                Return XperiosShared.ViewModels.XperiosLanguage.GetLanguageString("ToDate", "To Date")
+                Return XperiosLanguage.GetLanguageString("ToDate", "To Date")
             End If
             Return UserLabelDsc
         End Get
@@ -1698,7 +1698,7 @@ Public Class ConsultationEventSession_SelectBookingDataViewModel
         Get
             Dim UserLabelDsc As String = ""
             If UserGetLabelDsc("TuitionApplicant", UserLabelDsc) = False Then
-                Return XperiosShared.ViewModels.XperiosLanguage.GetLanguageString("TuitionApplicant", "Tuition Applicant")
+                Return XperiosLanguage.GetLanguageString("TuitionApplicant", "Tuition Applicant")
             End If
             Return UserLabelDsc
         End Get

@@ -73,7 +73,7 @@ Public Class ConsultationEventSession_SendNotificationsViewModel
       ' A user-defined label wins. Otherwise the language table is looked up by property name,
       ' with the English text as the fallback.
       If Not UserGetLabelDsc(NameOf(ActivityPlanDsc), LblDsc) Then
-        LblDsc = [Shared].ViewModels.XperiosLanguage.GetLanguageString(NameOf(ActivityPlanDsc), "Activity Plan")
+        LblDsc = XperiosLanguage.GetLanguageString(NameOf(ActivityPlanDsc), "Activity Plan")
       End If
       Return LblDsc
     End Get
@@ -149,7 +149,7 @@ Public Class ConsultationEventSession_SendNotificationsViewModel
     Get
       Dim LblDsc As String = ""
       If Not UserGetLabelDsc(NameOf(BusinessName), LblDsc) Then
-        LblDsc = [Shared].ViewModels.XperiosLanguage.GetLanguageString(NameOf(BusinessName), "Business Name")
+        LblDsc = XperiosLanguage.GetLanguageString(NameOf(BusinessName), "Business Name")
       End If
       Return LblDsc
     End Get
@@ -215,7 +215,7 @@ Public Class ConsultationEventSession_SendNotificationsViewModel
     Get
       Dim LblDsc As String = ""
       If Not UserGetLabelDsc(NameOf(BusinessTelNo), LblDsc) Then
-        LblDsc = [Shared].ViewModels.XperiosLanguage.GetLanguageString(NameOf(BusinessTelNo), "Business Tel No")
+        LblDsc = XperiosLanguage.GetLanguageString(NameOf(BusinessTelNo), "Business Tel No")
       End If
       Return LblDsc
     End Get
@@ -284,7 +284,7 @@ Public Class ConsultationEventSession_SendNotificationsViewModel
     Get
       Dim LblDsc As String = ""
       If Not UserGetLabelDsc(NameOf(ConsultationEvent), LblDsc) Then
-        LblDsc = [Shared].ViewModels.XperiosLanguage.GetLanguageString(NameOf(ConsultationEvent), "Consultation Event")
+        LblDsc = XperiosLanguage.GetLanguageString(NameOf(ConsultationEvent), "Consultation Event")
       End If
       Return LblDsc
     End Get
@@ -346,7 +346,7 @@ Public Class ConsultationEventSession_SendNotificationsViewModel
       If Not UserGetLabelDsc(NameOf(ConsultationEventDsc), LblDsc) Then
         ' Shares its default text "Consultation Event" with ConsultationEvent_Label, so both
         ' columns show the same caption unless a user label or language entry differs.
-        LblDsc = [Shared].ViewModels.XperiosLanguage.GetLanguageString(NameOf(ConsultationEventDsc), "Consultation Event")
+        LblDsc = XperiosLanguage.GetLanguageString(NameOf(ConsultationEventDsc), "Consultation Event")
       End If
       Return LblDsc
     End Get
@@ -422,7 +422,7 @@ Public Class ConsultationEventSession_SendNotificationsViewModel
     Get
       Dim LblDsc As String = ""
       If Not UserGetLabelDsc(NameOf(ConsultationEventSession), LblDsc) Then
-        LblDsc = [Shared].ViewModels.XperiosLanguage.GetLanguageString(NameOf(ConsultationEventSession), "Consultation Event Session")
+        LblDsc = XperiosLanguage.GetLanguageString(NameOf(ConsultationEventSession), "Consultation Event Session")
       End If
       Return LblDsc
     End Get
@@ -516,7 +516,7 @@ Public Class ConsultationEventSession_SendNotificationsViewModel
     Get
       Dim LblDsc As String = ""
       If Not UserGetLabelDsc(NameOf(Debtor), LblDsc) Then
-        LblDsc = [Shared].ViewModels.XperiosLanguage.GetLanguageString(NameOf(Debtor), "Debtor")
+        LblDsc = XperiosLanguage.GetLanguageString(NameOf(Debtor), "Debtor")
       End If
       Return LblDsc
     End Get
@@ -622,7 +622,7 @@ Public Class ConsultationEventSession_SendNotificationsViewModel
     Get
       Dim LblDsc As String = ""
       If Not UserGetLabelDsc(NameOf(FromDate), LblDsc) Then
-        LblDsc = [Shared].ViewModels.XperiosLanguage.GetLanguageString(NameOf(FromDate), "From Date")
+        LblDsc = XperiosLanguage.GetLanguageString(NameOf(FromDate), "From Date")
       End If
       Return LblDsc
     End Get
@@ -689,7 +689,7 @@ Public Class ConsultationEventSession_SendNotificationsViewModel
     Get
       Dim LblDsc As String = ""
       If Not UserGetLabelDsc(NameOf(FromEmail), LblDsc) Then
-        LblDsc = [Shared].ViewModels.XperiosLanguage.GetLanguageString(NameOf(FromEmail), "From Email")
+        LblDsc = XperiosLanguage.GetLanguageString(NameOf(FromEmail), "From Email")
       End If
       Return LblDsc
     End Get
@@ -755,7 +755,7 @@ Public Class ConsultationEventSession_SendNotificationsViewModel
         Get
             Dim LblDsc As String = ""
             If Not UserGetLabelDsc(NameOf(ParentEmail), LblDsc) Then
-                LblDsc = [Shared].ViewModels.XperiosLanguage.GetLanguageString(NameOf(ParentEmail), "Parent Email")
+                LblDsc = XperiosLanguage.GetLanguageString(NameOf(ParentEmail), "Parent Email")
             End If
             Return LblDsc
         End Get
@@ -823,7 +823,7 @@ Public Class ConsultationEventSession_SendNotificationsViewModel
         Get
             Dim LblDsc As String = ""
             If Not UserGetLabelDsc(NameOf(ParentFirstName), LblDsc) Then
-                LblDsc = [Shared].ViewModels.XperiosLanguage.GetLanguageString(NameOf(ParentFirstName), "Parent First Name")
+                LblDsc = XperiosLanguage.GetLanguageString(NameOf(ParentFirstName), "Parent First Name")
             End If
             Return LblDsc
         End Get
@@ -891,7 +891,7 @@ Public Class ConsultationEventSession_SendNotificationsViewModel
         Get
             Dim LblDsc As String = ""
             If Not UserGetLabelDsc(NameOf(ParentLastName), LblDsc) Then
-                LblDsc = [Shared].ViewModels.XperiosLanguage.GetLanguageString(NameOf(ParentLastName), "Parent Last Name")
+                LblDsc = XperiosLanguage.GetLanguageString(NameOf(ParentLastName), "Parent Last Name")
             End If
             Return LblDsc
         End Get
@@ -959,7 +959,7 @@ Public Class ConsultationEventSession_SendNotificationsViewModel
     Get
       Dim LblDsc As String = ""
       If Not UserGetLabelDsc(NameOf(PupilFirstName), LblDsc) Then
-        LblDsc = [Shared].ViewModels.XperiosLanguage.GetLanguageString(NameOf(PupilFirstName), "Pupil First Name")
+        LblDsc = XperiosLanguage.GetLanguageString(NameOf(PupilFirstName), "Pupil First Name")
       End If
       Return LblDsc
     End Get
@@ -1032,7 +1032,7 @@ Public Class ConsultationEventSession_SendNotificationsViewModel
     Get
       Dim LblDsc As String = ""
       If Not UserGetLabelDsc(NameOf(PupilID), LblDsc) Then
-        LblDsc = [Shared].ViewModels.XperiosLanguage.GetLanguageString(NameOf(PupilID), "Pupil ID")
+        LblDsc = XperiosLanguage.GetLanguageString(NameOf(PupilID), "Pupil ID")
       End If
       Return LblDsc
     End Get
@@ -1118,7 +1118,7 @@ Public Class ConsultationEventSession_SendNotificationsViewModel
     Get
       Dim LblDsc As String = ""
       If Not UserGetLabelDsc(NameOf(PupilLastName), LblDsc) Then
-        LblDsc = [Shared].ViewModels.XperiosLanguage.GetLanguageString(NameOf(PupilLastName), "Pupil Last Name")
+        LblDsc = XperiosLanguage.GetLanguageString(NameOf(PupilLastName), "Pupil Last Name")
       End If
       Return LblDsc
     End Get
@@ -1184,7 +1184,7 @@ Public Class ConsultationEventSession_SendNotificationsViewModel
     Get
       Dim LblDsc As String = ""
       If Not UserGetLabelDsc(NameOf(ReplyEmail), LblDsc) Then
-        LblDsc = [Shared].ViewModels.XperiosLanguage.GetLanguageString(NameOf(ReplyEmail), "Reply Email")
+        LblDsc = XperiosLanguage.GetLanguageString(NameOf(ReplyEmail), "Reply Email")
       End If
       Return LblDsc
     End Get
@@ -1250,7 +1250,7 @@ Public Class ConsultationEventSession_SendNotificationsViewModel
         Get
             Dim LblDsc As String = ""
             If Not UserGetLabelDsc(NameOf(TeacherFirstName), LblDsc) Then
-                LblDsc = [Shared].ViewModels.XperiosLanguage.GetLanguageString(NameOf(TeacherFirstName), "Teacher First Name")
+                LblDsc = XperiosLanguage.GetLanguageString(NameOf(TeacherFirstName), "Teacher First Name")
             End If
             Return LblDsc
         End Get
@@ -1317,7 +1317,7 @@ Public Class ConsultationEventSession_SendNotificationsViewModel
         Get
             Dim LblDsc As String = ""
             If Not UserGetLabelDsc(NameOf(TeacherLastName), LblDsc) Then
-                LblDsc = [Shared].ViewModels.XperiosLanguage.GetLanguageString(NameOf(TeacherLastName), "Teacher Last Name")
+                LblDsc = XperiosLanguage.GetLanguageString(NameOf(TeacherLastName), "Teacher Last Name")
             End If
             Return LblDsc
         End Get
@@ -1400,7 +1400,7 @@ Public Class ConsultationEventSession_SendNotificationsViewModel
     Get
       Dim LblDsc As String = ""
       If Not UserGetLabelDsc(NameOf(ToDate), LblDsc) Then
-        LblDsc = [Shared].ViewModels.XperiosLanguage.GetLanguageString(NameOf(ToDate), "To Date")
+        LblDsc = XperiosLanguage.GetLanguageString(NameOf(ToDate), "To Date")
       End If
       Return LblDsc
     End Get
@@ -1468,7 +1468,7 @@ Public Class ConsultationEventSession_SendNotificationsViewModel
     Get
       Dim LblDsc As String = ""
       If Not UserGetLabelDsc(NameOf(TuitionApplicant), LblDsc) Then
-        LblDsc = [Shared].ViewModels.XperiosLanguage.GetLanguageString(NameOf(TuitionApplicant), "Tuition Applicant")
+        LblDsc = XperiosLanguage.GetLanguageString(NameOf(TuitionApplicant), "Tuition Applicant")
       End If
       Return LblDsc
     End Get

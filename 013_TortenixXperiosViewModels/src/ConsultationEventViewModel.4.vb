@@ -54,7 +54,7 @@ Partial Public Class ConsultationEventViewModel
             If ModuleLicensed AndAlso ServiceTypeLK IsNot Nothing Then
                 ' Same five categories as the Tuition case in FilterLookup; keep the two lists in
                 ' step.
-                Dim AnyAvailable As Boolean = ServiceTypeLK.Any(Function(x) x.Archive = False AndAlso (x.ServiceTypeCategory = TortenixCoreEnums.ServiceTypeCategoryEnum.Activity OrElse x.ServiceTypeCategory = TortenixCoreEnums.ServiceTypeCategoryEnum.PrivateLesson OrElse x.ServiceTypeCategory = TortenixCoreEnums.ServiceTypeCategoryEnum.RoomSlot OrElse x.ServiceTypeCategory = TortenixCoreEnums.ServiceTypeCategoryEnum.ClassPeriod OrElse x.ServiceTypeCategory = TortenixCoreEnums.ServiceTypeCategoryEnum.VenuePeriod))
+                Dim AnyAvailable As Boolean = ServiceTypeLK.Any(Function(x) x.Archive = False AndAlso (x.ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Activity OrElse x.ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.PrivateLesson OrElse x.ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.RoomSlot OrElse x.ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.ClassPeriod OrElse x.ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.VenuePeriod))
                 Return AnyAvailable
             End If
 
@@ -68,7 +68,7 @@ Partial Public Class ConsultationEventViewModel
             Dim ModuleLicensed As Boolean = (XperiosViewModel.CurrentConfiguration.Modules And TortenixCoreEnums.SystemModules.Group)
 
             If ModuleLicensed AndAlso ServiceTypeLK IsNot Nothing Then
-                Dim AnyAvailable As Boolean = ServiceTypeLK.Any(Function(x) x.Archive = False AndAlso x.ServiceTypeCategory = TortenixCoreEnums.ServiceTypeCategoryEnum.GroupPeriod)
+                Dim AnyAvailable As Boolean = ServiceTypeLK.Any(Function(x) x.Archive = False AndAlso x.ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.GroupPeriod)
                 Return AnyAvailable
             End If
 
@@ -82,7 +82,7 @@ Partial Public Class ConsultationEventViewModel
             Dim ModuleLicensed As Boolean = (XperiosViewModel.CurrentConfiguration.Modules And TortenixCoreEnums.SystemModules.Audition)
 
             If ModuleLicensed AndAlso ServiceTypeLK IsNot Nothing Then
-                Dim AnyAvailable As Boolean = ServiceTypeLK.Any(Function(x) x.Archive = False AndAlso x.ServiceTypeCategory = TortenixCoreEnums.ServiceTypeCategoryEnum.AuditionPeriod)
+                Dim AnyAvailable As Boolean = ServiceTypeLK.Any(Function(x) x.Archive = False AndAlso x.ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.AuditionPeriod)
                 Return AnyAvailable
             End If
 
@@ -96,7 +96,7 @@ Partial Public Class ConsultationEventViewModel
             Dim ModuleLicensed As Boolean = (XperiosViewModel.CurrentConfiguration.Modules And TortenixCoreEnums.SystemModules.Assessment)
 
             If ModuleLicensed AndAlso ServiceTypeLK IsNot Nothing Then
-                Dim AnyAvailable As Boolean = ServiceTypeLK.Any(Function(x) x.Archive = False AndAlso x.ServiceTypeCategory = TortenixCoreEnums.ServiceTypeCategoryEnum.ExamPeriod)
+                Dim AnyAvailable As Boolean = ServiceTypeLK.Any(Function(x) x.Archive = False AndAlso x.ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.ExamPeriod)
                 Return AnyAvailable
             End If
 
@@ -109,7 +109,7 @@ Partial Public Class ConsultationEventViewModel
             Dim ModuleLicensed As Boolean = (XperiosViewModel.CurrentConfiguration.Modules And TortenixCoreEnums.SystemModules.EventManagement)
 
             If ModuleLicensed AndAlso ServiceTypeLK IsNot Nothing Then
-                Dim AnyAvailable As Boolean = ServiceTypeLK.Any(Function(x) x.Archive = False AndAlso x.ServiceTypeCategory = TortenixCoreEnums.ServiceTypeCategoryEnum.Event)
+                Dim AnyAvailable As Boolean = ServiceTypeLK.Any(Function(x) x.Archive = False AndAlso x.ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Event)
                 Return AnyAvailable
             End If
 
@@ -122,7 +122,7 @@ Partial Public Class ConsultationEventViewModel
             Dim ModuleLicensed As Boolean = (XperiosViewModel.CurrentConfiguration.Modules And TortenixCoreEnums.SystemModules.StudyCheck)
 
             If ModuleLicensed AndAlso ServiceTypeLK IsNot Nothing Then
-                Dim AnyAvailable As Boolean = ServiceTypeLK.Any(Function(x) x.Archive = False AndAlso x.ServiceTypeCategory = TortenixCoreEnums.ServiceTypeCategoryEnum.StudyPeriod)
+                Dim AnyAvailable As Boolean = ServiceTypeLK.Any(Function(x) x.Archive = False AndAlso x.ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.StudyPeriod)
                 Return AnyAvailable
             End If
 
@@ -225,17 +225,17 @@ Partial Public Class ConsultationEventViewModel
                         ' This set of five categories must match the one in TuitionFilterVisible.
                         ' Otherwise the Tuition filter could be offered with an empty list, or
                         ' hidden while items exist.
-                        Return LKList.Where(Function(x As ILKServiceTypeViewModel) x.Archive = False AndAlso (x.ServiceTypeCategory = TortenixCoreEnums.ServiceTypeCategoryEnum.Activity OrElse x.ServiceTypeCategory = TortenixCoreEnums.ServiceTypeCategoryEnum.PrivateLesson OrElse x.ServiceTypeCategory = TortenixCoreEnums.ServiceTypeCategoryEnum.RoomSlot OrElse x.ServiceTypeCategory = TortenixCoreEnums.ServiceTypeCategoryEnum.ClassPeriod OrElse x.ServiceTypeCategory = TortenixCoreEnums.ServiceTypeCategoryEnum.VenuePeriod)).ToList
+                        Return LKList.Where(Function(x As ILKServiceTypeViewModel) x.Archive = False AndAlso (x.ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Activity OrElse x.ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.PrivateLesson OrElse x.ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.RoomSlot OrElse x.ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.ClassPeriod OrElse x.ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.VenuePeriod)).ToList
                     Case 4 'Group
-                        Return LKList.Where(Function(x As ILKServiceTypeViewModel) x.Archive = False AndAlso x.ServiceTypeCategory = TortenixCoreEnums.ServiceTypeCategoryEnum.GroupPeriod).ToList
+                        Return LKList.Where(Function(x As ILKServiceTypeViewModel) x.Archive = False AndAlso x.ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.GroupPeriod).ToList
                     Case 5 'Audition
-                        Return LKList.Where(Function(x As ILKServiceTypeViewModel) x.Archive = False AndAlso x.ServiceTypeCategory = TortenixCoreEnums.ServiceTypeCategoryEnum.AuditionPeriod).ToList
+                        Return LKList.Where(Function(x As ILKServiceTypeViewModel) x.Archive = False AndAlso x.ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.AuditionPeriod).ToList
                     Case 6 'Assessment
-                        Return LKList.Where(Function(x As ILKServiceTypeViewModel) x.Archive = False AndAlso x.ServiceTypeCategory = TortenixCoreEnums.ServiceTypeCategoryEnum.ExamPeriod).ToList
+                        Return LKList.Where(Function(x As ILKServiceTypeViewModel) x.Archive = False AndAlso x.ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.ExamPeriod).ToList
                     Case 7 'Event
-                        Return LKList.Where(Function(x As ILKServiceTypeViewModel) x.Archive = False AndAlso x.ServiceTypeCategory = TortenixCoreEnums.ServiceTypeCategoryEnum.Event).ToList
+                        Return LKList.Where(Function(x As ILKServiceTypeViewModel) x.Archive = False AndAlso x.ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Event).ToList
                     Case 8 'Studycheck
-                        Return LKList.Where(Function(x As ILKServiceTypeViewModel) x.Archive = False AndAlso x.ServiceTypeCategory = TortenixCoreEnums.ServiceTypeCategoryEnum.StudyPeriod).ToList
+                        Return LKList.Where(Function(x As ILKServiceTypeViewModel) x.Archive = False AndAlso x.ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.StudyPeriod).ToList
                     Case Else
                         Return Nothing
                 End Select

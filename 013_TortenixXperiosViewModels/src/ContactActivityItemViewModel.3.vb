@@ -607,7 +607,7 @@ Partial Public Class ContactActivityItemViewModel
                         ' The Integer is compared against ContactCategoryEnum.None. A recipient
                         ' with that category hides the field in view mode, but edit mode still
                         ' shows it with its formatted text.
-                        Return If(Me.Recipient_ContactCategory = TortenixCoreEnums.ContactCategoryEnum.None, False, True)
+                        Return If(Me.Recipient_ContactCategory = ContactModel.ContactCategoryEnum.None, False, True)
                     Else
                         Return True
                     End If

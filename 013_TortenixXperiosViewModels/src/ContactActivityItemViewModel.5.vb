@@ -37,7 +37,7 @@ Partial Public Class ContactActivityItemViewModel
                     ' The default rule hides a field only in table view, and only when that row's
                     ' value is empty, so visibility can differ from row to row. Every other view
                     ' mode always shows the field.
-                    If Me.ViewMode = ApplicationEnums.frmDisplayViewModes.TableView Then
+                    If Me.ViewMode = ViewModeEnum.TableView Then
                         'Null Check
                         If Me.ContactID_FirstName = "" Then
                             ' In VB, = on strings treats Nothing as equal to "". A null column and
@@ -91,7 +91,7 @@ Partial Public Class ContactActivityItemViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = ApplicationEnums.frmDisplayViewModes.TableView Then
+                    If Me.ViewMode = ViewModeEnum.TableView Then
                         'Null Check
                         If Me.ContactID_MiddleName = "" Then
                             Return False
@@ -136,7 +136,7 @@ Partial Public Class ContactActivityItemViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = ApplicationEnums.frmDisplayViewModes.TableView Then
+                    If Me.ViewMode = ViewModeEnum.TableView Then
                         'Null Check
                         If Me.ContactID_LastName = "" Then
                             Return False
@@ -181,7 +181,7 @@ Partial Public Class ContactActivityItemViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = ApplicationEnums.frmDisplayViewModes.TableView Then
+                    If Me.ViewMode = ViewModeEnum.TableView Then
                         'Null Check
                         If Me.ContactID_KnownAs = "" Then
                             Return False
@@ -226,7 +226,7 @@ Partial Public Class ContactActivityItemViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = ApplicationEnums.frmDisplayViewModes.TableView Then
+                    If Me.ViewMode = ViewModeEnum.TableView Then
                         'Null Check
                         If Me.ContactID_Email = "" Then
                             Return False
@@ -271,7 +271,7 @@ Partial Public Class ContactActivityItemViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = ApplicationEnums.frmDisplayViewModes.TableView Then
+                    If Me.ViewMode = ViewModeEnum.TableView Then
                         'Null Check
                         If Me.ContactID_WorkEmail = "" Then
                             Return False
@@ -316,7 +316,7 @@ Partial Public Class ContactActivityItemViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = ApplicationEnums.frmDisplayViewModes.TableView Then
+                    If Me.ViewMode = ViewModeEnum.TableView Then
                         'Null Check
                         If Me.ContactID_WebSiteURL = "" Then
                             Return False
@@ -361,7 +361,7 @@ Partial Public Class ContactActivityItemViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = ApplicationEnums.frmDisplayViewModes.TableView Then
+                    If Me.ViewMode = ViewModeEnum.TableView Then
                         'Null Check
                         If Me.ContactID_LandLine1 = "" Then
                             Return False
@@ -406,7 +406,7 @@ Partial Public Class ContactActivityItemViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = ApplicationEnums.frmDisplayViewModes.TableView Then
+                    If Me.ViewMode = ViewModeEnum.TableView Then
                         'Null Check
                         If Me.ContactID_LandLine2 = "" Then
                             Return False
@@ -451,7 +451,7 @@ Partial Public Class ContactActivityItemViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = ApplicationEnums.frmDisplayViewModes.TableView Then
+                    If Me.ViewMode = ViewModeEnum.TableView Then
                         'Null Check
                         If Me.ContactID_Mobile1 = "" Then
                             Return False
@@ -496,7 +496,7 @@ Partial Public Class ContactActivityItemViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = ApplicationEnums.frmDisplayViewModes.TableView Then
+                    If Me.ViewMode = ViewModeEnum.TableView Then
                         'Null Check
                         If Me.ContactID_Mobile2 = "" Then
                             Return False
@@ -541,7 +541,7 @@ Partial Public Class ContactActivityItemViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = ApplicationEnums.frmDisplayViewModes.TableView Then
+                    If Me.ViewMode = ViewModeEnum.TableView Then
                         'Null Check
                         If Me.ContactID_AddressLine1 = "" Then
                             Return False
@@ -586,7 +586,7 @@ Partial Public Class ContactActivityItemViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = ApplicationEnums.frmDisplayViewModes.TableView Then
+                    If Me.ViewMode = ViewModeEnum.TableView Then
                         'Null Check
                         If Me.ContactID_AddressLine2 = "" Then
                             Return False
@@ -631,7 +631,7 @@ Partial Public Class ContactActivityItemViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = ApplicationEnums.frmDisplayViewModes.TableView Then
+                    If Me.ViewMode = ViewModeEnum.TableView Then
                         'Null Check
                         If Me.ContactID_Town = "" Then
                             Return False
@@ -676,7 +676,7 @@ Partial Public Class ContactActivityItemViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = ApplicationEnums.frmDisplayViewModes.TableView Then
+                    If Me.ViewMode = ViewModeEnum.TableView Then
                         'Null Check
                         If Me.ContactID_County = "" Then
                             Return False
@@ -721,7 +721,7 @@ Partial Public Class ContactActivityItemViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = ApplicationEnums.frmDisplayViewModes.TableView Then
+                    If Me.ViewMode = ViewModeEnum.TableView Then
                         'Null Check
                         If Me.ContactID_PostCode = "" Then
                             Return False
@@ -766,7 +766,7 @@ Partial Public Class ContactActivityItemViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = ApplicationEnums.frmDisplayViewModes.TableView Then
+                    If Me.ViewMode = ViewModeEnum.TableView Then
                         'Null Check
                         If Me.ContactID_CountryCode = "" Then
                             Return False
@@ -830,7 +830,7 @@ Partial Public Class ContactActivityItemViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = ApplicationEnums.frmDisplayViewModes.TableView Then
+                    If Me.ViewMode = ViewModeEnum.TableView Then
                         'Null Check
                         If Me.ContactID_CreatedDate = CDate(Nothing) Then
                             Return False
@@ -895,7 +895,7 @@ Partial Public Class ContactActivityItemViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = ApplicationEnums.frmDisplayViewModes.TableView Then
+                    If Me.ViewMode = ViewModeEnum.TableView Then
                         'Null Check
                         If Me.ContactID_ActiveToDate Is Nothing Then
                             Return False
@@ -995,7 +995,7 @@ Partial Public Class ContactActivityItemViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = ApplicationEnums.frmDisplayViewModes.TableView Then
+                    If Me.ViewMode = ViewModeEnum.TableView Then
                         'Null Check
                         If Me.ContactID_ContactCategory = Nothing Then
                             Return False

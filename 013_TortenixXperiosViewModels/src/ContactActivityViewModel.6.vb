@@ -18,7 +18,7 @@ Partial Public Class ContactActivityViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Core.XPViewModeEnum.View_Mode Then
+                    If Me.ViewMode = ViewModeEnum.View_Mode Then
                         If Me.UserID_SchoolArea.HasValue = False Then
                             Return False
                         End If
@@ -64,7 +64,7 @@ Partial Public Class ContactActivityViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Core.XPViewModeEnum.View_Mode Then
+                    If Me.ViewMode = ViewModeEnum.View_Mode Then
                         If Me.UserID_CentreArea.HasValue = False Then
                             Return False
                         End If
@@ -106,7 +106,7 @@ Partial Public Class ContactActivityViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Core.XPViewModeEnum.View_Mode Then
+                    If Me.ViewMode = ViewModeEnum.View_Mode Then
                         If Me.UserID_TeacherArea.HasValue = False Then
                             Return False
                         End If
@@ -149,7 +149,7 @@ Partial Public Class ContactActivityViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Core.XPViewModeEnum.View_Mode Then
+                    If Me.ViewMode = ViewModeEnum.View_Mode Then
                         ' VB string comparison treats Nothing as equal to "", so a missing
                         ' linked record also hides the name in view mode.
                         If Me.UserID_SchoolName = "" Then

@@ -16,7 +16,7 @@ Partial Public Class ContactActivityViewModel
                     DisplayErrorMessage("Get child ContactActivityItem records", replyContext.ErrorContext, True, Nothing)
                     ' On failure, this reply is returned and the attachment fetch below is
                     ' skipped.
-                    GetLinkedTablesAsync = replyContext.ToServerReplyContext
+                    Return replyContext.ToServerReplyContext
                     Exit Function
                 End If
                 Me.ItemModel.ContactActivityItemModels = replyContext.ModelList
@@ -28,7 +28,7 @@ Partial Public Class ContactActivityViewModel
             Using replyContext As ServerModelListReplyContext(Of ContactActivityAttachmentModel) = Await Me.ContactActivityAttachmentViewModelCollection.GetItemsByContactActivityAsync(Me.ContactActivity, False)
                 If Not replyContext.Success Then
                     DisplayErrorMessage("Get child ContactActivityAttachment records", replyContext.ErrorContext, True, Nothing)
-                    GetLinkedTablesAsync = replyContext.ToServerReplyContext
+                    Return replyContext.ToServerReplyContext
                     Exit Function
                 End If
                 Me.ItemModel.ContactActivityAttachmentModels = replyContext.ModelList
@@ -67,7 +67,7 @@ Partial Public Class ContactActivityViewModel
                 End If
             End If
         End If
-        SaveDataAsync = reply
+        Return reply
     End Function
     Public Overrides Async Function LoadLookupsAsync() As Task(Of Boolean)
         If Not Me.LookupsLoaded Then

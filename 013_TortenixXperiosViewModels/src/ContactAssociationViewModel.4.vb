@@ -68,7 +68,7 @@ Partial Public Class ContactAssociationViewModel
             ' The override key includes the "ChildContactID_" prefix, so each section can be
             ' relabelled separately while both share the language key "AnonymisedDate".
             If Not Me.UserGetLabelDsc("ChildContactID_AnonymisedDate", strOut) Then
-                strOut = Me.XperiosLanguage.GetLanguageString("AnonymisedDate", "Anonymised Date")
+                strOut = XperiosLanguage.GetLanguageString("AnonymisedDate", "Anonymised Date")
             End If
 
 
@@ -124,7 +124,7 @@ Partial Public Class ContactAssociationViewModel
             Dim strOut As String = ""
 
             If Not Me.UserGetLabelDsc("ChildContactID_UserArchive", strOut) Then
-                strOut = Me.XperiosLanguage.GetLanguageString("UserArchive", "User Archive")
+                strOut = XperiosLanguage.GetLanguageString("UserArchive", "User Archive")
             End If
 
 
@@ -171,7 +171,7 @@ Partial Public Class ContactAssociationViewModel
             Dim strOut As String = ""
 
             If Not Me.UserGetLabelDsc("ChildContactID_DebtorArchive", strOut) Then
-                strOut = Me.XperiosLanguage.GetLanguageString("DebtorArchive", "Debtor Archive")
+                strOut = XperiosLanguage.GetLanguageString("DebtorArchive", "Debtor Archive")
             End If
 
 
@@ -214,7 +214,7 @@ Partial Public Class ContactAssociationViewModel
             Dim strOut As String = ""
 
             If Not Me.UserGetLabelDsc("ChildContactID_SchoolArchive", strOut) Then
-                strOut = Me.XperiosLanguage.GetLanguageString("SchoolArchive", "School Archive")
+                strOut = XperiosLanguage.GetLanguageString("SchoolArchive", "School Archive")
             End If
 
 
@@ -257,7 +257,7 @@ Partial Public Class ContactAssociationViewModel
             Dim strOut As String = ""
 
             If Not Me.UserGetLabelDsc("ChildContactID_CentreArchive", strOut) Then
-                strOut = Me.XperiosLanguage.GetLanguageString("CentreArchive", "Centre Archive")
+                strOut = XperiosLanguage.GetLanguageString("CentreArchive", "Centre Archive")
             End If
 
 
@@ -300,7 +300,7 @@ Partial Public Class ContactAssociationViewModel
             Dim strOut As String = ""
 
             If Not Me.UserGetLabelDsc("ChildContactID_TeacherArchive", strOut) Then
-                strOut = Me.XperiosLanguage.GetLanguageString("TeacherArchive", "Teacher Archive")
+                strOut = XperiosLanguage.GetLanguageString("TeacherArchive", "Teacher Archive")
             End If
 
 
@@ -343,7 +343,7 @@ Partial Public Class ContactAssociationViewModel
             Dim strOut As String = ""
 
             If Not Me.UserGetLabelDsc("ChildContactID_BookerArchive", strOut) Then
-                strOut = Me.XperiosLanguage.GetLanguageString("BookerArchive", "Booker Archive")
+                strOut = XperiosLanguage.GetLanguageString("BookerArchive", "Booker Archive")
             End If
 
 
@@ -386,7 +386,7 @@ Partial Public Class ContactAssociationViewModel
             Dim strOut As String = ""
 
             If Not Me.UserGetLabelDsc("ChildContactID_PupilArchive", strOut) Then
-                strOut = Me.XperiosLanguage.GetLanguageString("PupilArchive", "Pupil Archive")
+                strOut = XperiosLanguage.GetLanguageString("PupilArchive", "Pupil Archive")
             End If
 
 
@@ -429,7 +429,7 @@ Partial Public Class ContactAssociationViewModel
             Dim strOut As String = ""
 
             If Not Me.UserGetLabelDsc("ChildContactID_RepairerArchive", strOut) Then
-                strOut = Me.XperiosLanguage.GetLanguageString("RepairerArchive", "Repairer Archive")
+                strOut = XperiosLanguage.GetLanguageString("RepairerArchive", "Repairer Archive")
             End If
 
 
@@ -472,7 +472,7 @@ Partial Public Class ContactAssociationViewModel
             Dim strOut As String = ""
 
             If Not Me.UserGetLabelDsc("ChildContactID_CustomerArchive", strOut) Then
-                strOut = Me.XperiosLanguage.GetLanguageString("CustomerArchive", "Customer Archive")
+                strOut = XperiosLanguage.GetLanguageString("CustomerArchive", "Customer Archive")
             End If
 
 
@@ -521,7 +521,7 @@ Partial Public Class ContactAssociationViewModel
             Dim strOut As String = ""
 
             If Not Me.UserGetLabelDsc("ChildContactID_AccountNo", strOut) Then
-                strOut = Me.XperiosLanguage.GetLanguageString("AccountNo", "Account No")
+                strOut = XperiosLanguage.GetLanguageString("AccountNo", "Account No")
             End If
 
 
@@ -568,7 +568,7 @@ Partial Public Class ContactAssociationViewModel
             Dim strOut As String = ""
 
             If Not Me.UserGetLabelDsc("ChildContactID_CustomerNo", strOut) Then
-                strOut = Me.XperiosLanguage.GetLanguageString("CustomerNo", "Customer No")
+                strOut = XperiosLanguage.GetLanguageString("CustomerNo", "Customer No")
             End If
 
 
@@ -617,7 +617,7 @@ Partial Public Class ContactAssociationViewModel
             Dim strOut As String = ""
 
             If Not Me.UserGetLabelDsc("ChildContactID_SchoolArea", strOut) Then
-                strOut = Me.XperiosLanguage.GetLanguageString("SchoolArea", "School Area")
+                strOut = XperiosLanguage.GetLanguageString("SchoolArea", "School Area")
             End If
 
 
@@ -662,7 +662,7 @@ Partial Public Class ContactAssociationViewModel
             Dim strOut As String = ""
 
             If Not Me.UserGetLabelDsc("ChildContactID_CentreArea", strOut) Then
-                strOut = Me.XperiosLanguage.GetLanguageString("CentreArea", "Centre Area")
+                strOut = XperiosLanguage.GetLanguageString("CentreArea", "Centre Area")
             End If
 
 
@@ -706,7 +706,7 @@ Partial Public Class ContactAssociationViewModel
             Dim strOut As String = ""
 
             If Not Me.UserGetLabelDsc("ChildContactID_TeacherArea", strOut) Then
-                strOut = Me.XperiosLanguage.GetLanguageString("TeacherArea", "Teacher Area")
+                strOut = XperiosLanguage.GetLanguageString("TeacherArea", "Teacher Area")
             End If
 
 
@@ -752,7 +752,7 @@ Partial Public Class ContactAssociationViewModel
             Dim strOut As String = ""
 
             If Not Me.UserGetLabelDsc("ChildContactID_SchoolName", strOut) Then
-                strOut = Me.XperiosLanguage.GetLanguageString("SchoolName", "School Name")
+                strOut = XperiosLanguage.GetLanguageString("SchoolName", "School Name")
             End If
 
 
@@ -808,7 +808,7 @@ Partial Public Class ContactAssociationViewModel
             Dim strOut As String = ""
 
             If Not Me.UserGetLabelDsc("ContactID_ContactName", strOut) Then
-                strOut = Me.XperiosLanguage.GetLanguageString("ContactName", "Contact Name")
+                strOut = XperiosLanguage.GetLanguageString("ContactName", "Contact Name")
             End If
 
 
@@ -853,7 +853,7 @@ Partial Public Class ContactAssociationViewModel
             Dim strOut As String = ""
 
             If Not Me.UserGetLabelDsc("ContactID_Individual", strOut) Then
-                strOut = Me.XperiosLanguage.GetLanguageString("Individual", "Individual")
+                strOut = XperiosLanguage.GetLanguageString("Individual", "Individual")
             End If
 
 
@@ -898,7 +898,7 @@ Partial Public Class ContactAssociationViewModel
             Dim strOut As String = ""
 
             If Not Me.UserGetLabelDsc("ContactID_Title", strOut) Then
-                strOut = Me.XperiosLanguage.GetLanguageString("Title", "Title")
+                strOut = XperiosLanguage.GetLanguageString("Title", "Title")
             End If
 
 
@@ -943,7 +943,7 @@ Partial Public Class ContactAssociationViewModel
             Dim strOut As String = ""
 
             If Not Me.UserGetLabelDsc("ContactID_FirstName", strOut) Then
-                strOut = Me.XperiosLanguage.GetLanguageString("FirstName", "First Name")
+                strOut = XperiosLanguage.GetLanguageString("FirstName", "First Name")
             End If
 
 
@@ -987,7 +987,7 @@ Partial Public Class ContactAssociationViewModel
             Dim strOut As String = ""
 
             If Not Me.UserGetLabelDsc("ContactID_MiddleName", strOut) Then
-                strOut = Me.XperiosLanguage.GetLanguageString("MiddleName", "Middle Name")
+                strOut = XperiosLanguage.GetLanguageString("MiddleName", "Middle Name")
             End If
 
 
@@ -1032,7 +1032,7 @@ Partial Public Class ContactAssociationViewModel
             Dim strOut As String = ""
 
             If Not Me.UserGetLabelDsc("ContactID_LastName", strOut) Then
-                strOut = Me.XperiosLanguage.GetLanguageString("LastName", "Last Name")
+                strOut = XperiosLanguage.GetLanguageString("LastName", "Last Name")
             End If
 
 

@@ -379,7 +379,7 @@ Public Class ContactAssociationViewModelCollection
             ' created.
             If Not LKContactAssociationModelReply.Success Then
                 ServerReplyContext.SetError(LKContactAssociationModelReply.ErrorContext, "")
-                GetLookupItemAsync = ServerReplyContext
+                Return ServerReplyContext
                 Exit Function
             End If
 
@@ -393,7 +393,7 @@ Public Class ContactAssociationViewModelCollection
             Await SetCurrentListItemAsync(ContactAssociationViewModel)
 
             'Return the Server Reply Object
-            GetLookupItemAsync = ServerReplyContext
+            Return ServerReplyContext
         End Using
     End Function
 #End Region
@@ -408,7 +408,7 @@ Public Class ContactAssociationViewModelCollection
             'Get collection of Lookup Model Objects from Datastore:
             Dim LKModelListReply As ServerLKModelListReplyContext(Of LKContactAssociationModel) = Await ContactAssociationProxy.ContactAssociationLookupAsync(Predicate)
             If Not LKModelListReply.Success Then
-                GetLookupListAsync = LKModelListReply.ToServerReplyContext
+                Return LKModelListReply.ToServerReplyContext
                 Exit Function
             End If
 
@@ -426,7 +426,7 @@ Public Class ContactAssociationViewModelCollection
         'NOTE: Only retrieve LINKED TABLES relevant to list when IsLookupList = True
 
         'Return the Server Reply Object to the Caller
-        GetLookupListAsync = New ServerReplyContext
+        Return New ServerReplyContext
 
     End Function
 #End Region
@@ -440,7 +440,7 @@ Public Class ContactAssociationViewModelCollection
             'Get collection of Lookup Model Objects from Datastore:
             Dim LKModelListReply As ServerLKModelListReplyContext(Of LKContactAssociationModel) = Await ContactAssociationProxy.ContactAssociationLookupByChildContactIDAsync(ChildContactID)
             If Not LKModelListReply.Success Then
-                GetLookupByChildContactIDAsync = LKModelListReply.ToServerReplyContext
+                Return LKModelListReply.ToServerReplyContext
                 Exit Function
             End If
 
@@ -460,7 +460,7 @@ Public Class ContactAssociationViewModelCollection
             'NOTE: Only retrieve LINKED TABLES relevant to list when IsLookupList = True
 
             'Return the Server Reply Object to the Caller
-            GetLookupByChildContactIDAsync = New ServerReplyContext
+            Return New ServerReplyContext
 
         End Using
     End Function
@@ -475,7 +475,7 @@ Public Class ContactAssociationViewModelCollection
             'Get collection of Lookup Model Objects from Datastore:
             Dim LKModelListReply As ServerLKModelListReplyContext(Of LKContactAssociationModel) = Await ContactAssociationProxy.ContactAssociationLookupByJobRoleAsync(JobRole)
             If Not LKModelListReply.Success Then
-                GetLookupByJobRoleAsync = LKModelListReply.ToServerReplyContext
+                Return LKModelListReply.ToServerReplyContext
                 Exit Function
             End If
 
@@ -492,7 +492,7 @@ Public Class ContactAssociationViewModelCollection
             'NOTE: Only retrieve LINKED TABLES relevant to list when IsLookupList = True
 
             'Return the Server Reply Object to the Caller
-            GetLookupByJobRoleAsync = New ServerReplyContext
+            Return New ServerReplyContext
 
         End Using
     End Function
@@ -507,7 +507,7 @@ Public Class ContactAssociationViewModelCollection
             'Get collection of Lookup Model Objects from Datastore:
             Dim LKModelListReply As ServerLKModelListReplyContext(Of LKContactAssociationModel) = Await ContactAssociationProxy.ContactAssociationLookupByContactIDAsync(ContactID)
             If Not LKModelListReply.Success Then
-                GetLookupByContactIDAsync = LKModelListReply.ToServerReplyContext
+                Return LKModelListReply.ToServerReplyContext
                 Exit Function
             End If
 
@@ -524,7 +524,7 @@ Public Class ContactAssociationViewModelCollection
             'NOTE: Only retrieve LINKED TABLES relevant to list when IsLookupList = True
 
             'Return the Server Reply Object to the Caller
-            GetLookupByContactIDAsync = New ServerReplyContext
+            Return New ServerReplyContext
 
         End Using
     End Function
@@ -539,7 +539,7 @@ Public Class ContactAssociationViewModelCollection
             'Get collection of Lookup Model Objects from Datastore:
             Dim LKModelListReply As ServerLKModelListReplyContext(Of LKContactAssociationModel) = Await ContactAssociationProxy.ContactAssociationLookupByPersonaAsync(Persona)
             If Not LKModelListReply.Success Then
-                GetLookupByPersonaAsync = LKModelListReply.ToServerReplyContext
+                Return LKModelListReply.ToServerReplyContext
                 Exit Function
             End If
 
@@ -557,7 +557,7 @@ Public Class ContactAssociationViewModelCollection
             'NOTE: Only retrieve LINKED TABLES relevant to list when IsLookupList = True
 
             'Return the Server Reply Object to the Caller
-            GetLookupByPersonaAsync = New ServerReplyContext
+            Return New ServerReplyContext
 
         End Using
     End Function
@@ -589,7 +589,7 @@ Public Class ContactAssociationViewModelCollection
             RaisePropertyChanged("VmFilteredList")
         End If
 
-        GetItemAsync = ModelReply
+        Return ModelReply
     End Function
 #End Region
 
@@ -605,7 +605,7 @@ Public Class ContactAssociationViewModelCollection
             'Assign Core Model to Core View Model: -->
             Await LoadListAsync(ModelListReply, (Offset = 0))
 
-            GetListAsync = ModelListReply.ToServerReplyContext
+            Return ModelListReply.ToServerReplyContext
         End Using
     End Function
 
@@ -627,7 +627,7 @@ Public Class ContactAssociationViewModelCollection
             End If
 
             'Return the ServerReplyContext
-            GetItemsByChildContactIDAsync = ModelListReply
+            Return ModelListReply
         End With
     End Function
 
@@ -645,7 +645,7 @@ Public Class ContactAssociationViewModelCollection
             End If
 
             'Return the ServerReplyContext
-            GetItemsByJobRoleAsync = ModelListReply
+            Return ModelListReply
         End With
     End Function
 
@@ -663,7 +663,7 @@ Public Class ContactAssociationViewModelCollection
             End If
 
             'Return the ServerReplyContext
-            GetItemsByContactIDAsync = ModelListReply
+            Return ModelListReply
         End With
     End Function
 
@@ -681,7 +681,7 @@ Public Class ContactAssociationViewModelCollection
             End If
 
             'Return the ServerReplyContext
-            GetItemsByPersonaAsync = ModelListReply
+            Return ModelListReply
         End With
     End Function
 
@@ -932,7 +932,7 @@ Public Class ContactAssociationViewModelCollection
 
             LookupsLoaded = True
         End If
-        LoadLookupsAsync = True
+        Return True
     End Function
 #End Region
 
@@ -977,7 +977,7 @@ Public Class ContactAssociationViewModelCollection
             RefreshCollectionList(DataEnums.SetCurrentRecordEnum.First)
 
             'Return the ServerReplyContext
-            GetChildContactLookupItemsAsync = LKModelListReply
+            Return LKModelListReply
         End With
 
     End Function
@@ -1003,7 +1003,7 @@ Public Class ContactAssociationViewModelCollection
             RefreshCollectionList(DataEnums.SetCurrentRecordEnum.First)
 
             'Return the ServerReplyContext
-            GetParentContactLookupItemsAsync = LKModelListReply
+            Return LKModelListReply
         End With
 
     End Function

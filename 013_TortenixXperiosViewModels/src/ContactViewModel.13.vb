@@ -38,63 +38,63 @@ Partial Public Class ContactViewModel
             CreateContactCategoryTypeViewModels()
 
             'Merge rights for User model
-            If (ContactCategory And Core.ContactCategory.User) <> 0 Then
+            If (ContactCategory And XperiosEnums.ContactCategoryEnum.User) <> 0 Then
                 Dim g = Await UserViewModel.InitialiseDataloadAsync().ConfigureAwait(False)
                 XperiosViewModel.MergeToolbars(ToolBarItems, UserViewModel.DefineMenuToolBar())
             End If
 
 
             ' Merge rights for Debtor and Pupil models.
-            If (ContactCategory And Core.ContactCategory.Debtor) <> 0 Then
+            If (ContactCategory And XperiosEnums.ContactCategoryEnum.Debtor) <> 0 Then
                 Dim h = Await DebtorViewModel.InitialiseDataloadAsync().ConfigureAwait(False)
                 XperiosViewModel.MergeToolbars(ToolBarItems, DebtorViewModel.DefineMenuToolBar())
             End If
-            If (ContactCategory And Core.ContactCategory.Pupil) <> 0 Then
+            If (ContactCategory And XperiosEnums.ContactCategoryEnum.Pupil) <> 0 Then
                 Dim h = Await PupilViewModel.InitialiseDataloadAsync().ConfigureAwait(False)
                 XperiosViewModel.MergeToolbars(ToolBarItems, PupilViewModel.DefineMenuToolBar())
             End If
 
             'Merge rights for Teacher model
-            If (ContactCategory And Core.ContactCategory.Teacher) <> 0 Then
+            If (ContactCategory And XperiosEnums.ContactCategoryEnum.Teacher) <> 0 Then
                 Dim h = Await TeacherViewModel.InitialiseDataloadAsync().ConfigureAwait(False)
                 XperiosViewModel.MergeToolbars(ToolBarItems, TeacherViewModel.DefineMenuToolBar())
             End If
 
             'Merge rights for Booker model
-            If (ContactCategory And Core.ContactCategory.Booker) <> 0 Then
+            If (ContactCategory And XperiosEnums.ContactCategoryEnum.Booker) <> 0 Then
                 Dim h = Await BookerViewModel.InitialiseDataloadAsync().ConfigureAwait(False)
                 XperiosViewModel.MergeToolbars(ToolBarItems, BookerViewModel.DefineMenuToolBar())
             End If
 
             'Merge rights for School model
-            If (ContactCategory And Core.ContactCategory.School) <> 0 Then
+            If (ContactCategory And XperiosEnums.ContactCategoryEnum.School) <> 0 Then
                 Dim h = Await SchoolViewModel.InitialiseDataloadAsync().ConfigureAwait(False)
                 XperiosViewModel.MergeToolbars(ToolBarItems, SchoolViewModel.DefineMenuToolBar())
             End If
 
             'Merge rights for Centre model
-            If (ContactCategory And Core.ContactCategory.Centre) <> 0 Then
+            If (ContactCategory And XperiosEnums.ContactCategoryEnum.Centre) <> 0 Then
                 Dim h = Await CentreViewModel.InitialiseDataloadAsync().ConfigureAwait(False)
                 XperiosViewModel.MergeToolbars(ToolBarItems, CentreViewModel.DefineMenuToolBar())
             End If
 
             'Merge rights for Repairer model
-            If (ContactCategory And Core.ContactCategory.Repairer) <> 0 Then
+            If (ContactCategory And XperiosEnums.ContactCategoryEnum.Repairer) <> 0 Then
                 Dim h = Await RepairerViewModel.InitialiseDataloadAsync().ConfigureAwait(False)
                 XperiosViewModel.MergeToolbars(ToolBarItems, RepairerViewModel.DefineMenuToolBar())
             End If
 
             'Merge rights for Customer model
-            If (ContactCategory And Core.ContactCategory.Customer) <> 0 Then
+            If (ContactCategory And XperiosEnums.ContactCategoryEnum.Customer) <> 0 Then
                 Dim h = Await CustomerViewModel.InitialiseDataloadAsync().ConfigureAwait(False)
                 XperiosViewModel.MergeToolbars(ToolBarItems, CustomerViewModel.DefineMenuToolBar())
             End If
 
             ' Merged only once when any of School, Centre or Teacher is set, however many of them
             ' are set.
-            If ((ContactCategory And Core.ContactCategory.School) <> 0 OrElse
-                (ContactCategory And Core.ContactCategory.Centre) <> 0 OrElse
-                (ContactCategory And Core.ContactCategory.Teacher) <> 0) Then
+            If ((ContactCategory And XperiosEnums.ContactCategoryEnum.School) <> 0 OrElse
+                (ContactCategory And XperiosEnums.ContactCategoryEnum.Centre) <> 0 OrElse
+                (ContactCategory And XperiosEnums.ContactCategoryEnum.Teacher) <> 0) Then
 
                 XperiosViewModel.MergeToolbars(ToolBarItems, ActivityPlanViewModelCollection.DefineMenuToolBar())
 
@@ -102,11 +102,11 @@ Partial Public Class ContactViewModel
             End If
 
             ' Ledger and lesson toolbars are merged once if any of these five roles is set.
-            If ((ContactCategory And Core.ContactCategory.Debtor) <> 0 OrElse
-                (ContactCategory And Core.ContactCategory.Pupil) <> 0 OrElse
-                (ContactCategory And Core.ContactCategory.School) <> 0 OrElse
-                (ContactCategory And Core.ContactCategory.Centre) <> 0 OrElse
-                (ContactCategory And Core.ContactCategory.Teacher) <> 0) Then
+            If ((ContactCategory And XperiosEnums.ContactCategoryEnum.Debtor) <> 0 OrElse
+                (ContactCategory And XperiosEnums.ContactCategoryEnum.Pupil) <> 0 OrElse
+                (ContactCategory And XperiosEnums.ContactCategoryEnum.School) <> 0 OrElse
+                (ContactCategory And XperiosEnums.ContactCategoryEnum.Centre) <> 0 OrElse
+                (ContactCategory And XperiosEnums.ContactCategoryEnum.Teacher) <> 0) Then
 
                 XperiosViewModel.MergeToolbars(ToolBarItems, ContactLedgerViewModelCollection.DefineMenuToolBar())
                 XperiosViewModel.MergeToolbars(ToolBarItems, PupilActivityViewModelCollection.DefinePupilActivityMenuToolBar(ServiceTypeModel.ServiceTypeCategorySetEnum.Lessons, False))

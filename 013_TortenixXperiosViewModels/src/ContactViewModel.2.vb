@@ -525,37 +525,37 @@ Partial Public Class ContactViewModel
             Else
                 ' A null category matches no case and falls to Case Else, giving an empty string.
                 Select Case ContactCategory
-                    Case ContactModel.ContactCategoryOption.None
+                    Case ContactModel.ContactCategoryEnum.None
                         ' These texts are fixed strings, not language lookups, so they are not
                         ' translated unless user code supplies a formatted value.
                         Return "None"
-                    Case ContactModel.ContactCategoryOption.User
+                    Case ContactModel.ContactCategoryEnum.User
                         Return "User"
-                    Case ContactModel.ContactCategoryOption.XperiosTeacher
+                    Case ContactModel.ContactCategoryEnum.XperiosTeacher
                         Return "XperiosTeacher"
-                    Case ContactModel.ContactCategoryOption.Prospect
+                    Case ContactModel.ContactCategoryEnum.Prospect
                         Return "Prospect"
-                    Case ContactModel.ContactCategoryOption.Centre
+                    Case ContactModel.ContactCategoryEnum.Centre
                         Return "Centre"
-                    Case ContactModel.ContactCategoryOption.Repairer
+                    Case ContactModel.ContactCategoryEnum.Repairer
                         Return "Repairer"
-                    Case ContactModel.ContactCategoryOption.Debtor
+                    Case ContactModel.ContactCategoryEnum.Debtor
                         Return "Debtor"
-                    Case ContactModel.ContactCategoryOption.ParentGuardian
+                    Case ContactModel.ContactCategoryEnum.ParentGuardian
                         Return "ParentGuardian"
-                    Case ContactModel.ContactCategoryOption.Teacher
+                    Case ContactModel.ContactCategoryEnum.Teacher
                         Return "Teacher"
-                    Case ContactModel.ContactCategoryOption.XperiosCustomer
+                    Case ContactModel.ContactCategoryEnum.XperiosCustomer
                         Return "XperiosCustomer"
-                    Case ContactModel.ContactCategoryOption.Crediror
+                    Case ContactModel.ContactCategoryEnum.Crediror
                         Return "Crediror"
-                    Case ContactModel.ContactCategoryOption.Pupil
+                    Case ContactModel.ContactCategoryEnum.Pupil
                         Return "Pupil"
-                    Case ContactModel.ContactCategoryOption.Booker
+                    Case ContactModel.ContactCategoryEnum.Booker
                         Return "Booker"
-                    Case ContactModel.ContactCategoryOption.School
+                    Case ContactModel.ContactCategoryEnum.School
                         Return "School"
-                    Case ContactModel.ContactCategoryOption.XperiosUser
+                    Case ContactModel.ContactCategoryEnum.XperiosUser
                         Return "XperiosUser"
                     Case Else
                         Return ""
@@ -632,7 +632,7 @@ Partial Public Class ContactViewModel
                     ' null category doesn't match that case and is still shown.
                     If ViewMode = ViewModeEnum.View Then
                         Select Case ContactCategory
-                            Case ContactModel.ContactCategoryOption.None
+                            Case ContactModel.ContactCategoryEnum.None
                                 Return False
                         End Select
                     End If

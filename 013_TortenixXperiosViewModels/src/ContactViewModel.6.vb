@@ -557,61 +557,61 @@ Partial Public Class ContactViewModel
     ''' </summary>
     Public ReadOnly Property IsUser() As Boolean
         Get
-            Return (Me.ContactCategory And TortenixCoreEnums.Contactcat.User)
+            Return (Me.ContactCategory And XperiosEnums.ContactCategoryEnum.User)
         End Get
     End Property
 
     Public ReadOnly Property IsBooker() As Boolean
         Get
-            Return (Me.ContactCategory And TortenixCoreEnums.Contactcat.Booker)
+            Return (Me.ContactCategory And XperiosEnums.ContactCategoryEnum.Booker)
         End Get
     End Property
 
     Public ReadOnly Property IsDebtor() As Boolean
         Get
-            Return (Me.ContactCategory And TortenixCoreEnums.Contactcat.Debtor)
+            Return (Me.ContactCategory And XperiosEnums.ContactCategoryEnum.Debtor)
         End Get
     End Property
 
     Public ReadOnly Property IsPupil() As Boolean
         Get
-            Return (Me.ContactCategory And TortenixCoreEnums.Contactcat.Pupil)
+            Return (Me.ContactCategory And XperiosEnums.ContactCategoryEnum.Pupil)
         End Get
     End Property
 
     Public ReadOnly Property IsTeacher() As Boolean
         Get
-            Return (Me.ContactCategory And TortenixCoreEnums.Contactcat.Teacher)
+            Return (Me.ContactCategory And XperiosEnums.ContactCategoryEnum.Teacher)
         End Get
     End Property
 
     Public ReadOnly Property IsRepairer() As Boolean
         Get
-            Return (Me.ContactCategory And TortenixCoreEnums.Contactcat.Repairer)
+            Return (Me.ContactCategory And XperiosEnums.ContactCategoryEnum.Repairer)
         End Get
     End Property
 
     Public ReadOnly Property IsXperiosCustomer() As Boolean
         Get
-            Return (Me.ContactCategory And TortenixCoreEnums.Contactcat.XperiosCustomer)
+            Return (Me.ContactCategory And XperiosEnums.ContactCategoryEnum.XperiosCustomer)
         End Get
     End Property
 
     Public ReadOnly Property IsXperiosUser() As Boolean
         Get
-            Return (Me.ContactCategory And TortenixCoreEnums.Contactcat.XperiosUser)
+            Return (Me.ContactCategory And XperiosEnums.ContactCategoryEnum.XperiosUser)
         End Get
     End Property
 
     Public ReadOnly Property IsSchool() As Boolean
         Get
-            Return (Me.ContactCategory And TortenixCoreEnums.Contactcat.School)
+            Return (Me.ContactCategory And XperiosEnums.ContactCategoryEnum.School)
         End Get
     End Property
 
     Public ReadOnly Property IsCentre() As Boolean
         Get
-            Return (Me.ContactCategory And TortenixCoreEnums.Contactcat.Centre)
+            Return (Me.ContactCategory And XperiosEnums.ContactCategoryEnum.Centre)
         End Get
     End Property
 

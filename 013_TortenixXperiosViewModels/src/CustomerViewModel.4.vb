@@ -420,47 +420,47 @@ Partial Public Class CustomerViewModel
             ' through the language lookup.
             Select Case PaymentProvider
 
-                Case XperiosEnums.PaymentProviderEnum.None
+                Case Tortenix.Xperios.Core.DataEnums.PaymentProviderEnum.None
 
                     Return XperiosLanguage.GetLanguageString("None", "None")
 
-                Case XperiosEnums.PaymentProviderEnum.ZendevioPay
+                Case Tortenix.Xperios.Core.DataEnums.PaymentProviderEnum.ZendevioPay
 
                     Return "Zendevio Pay"
 
-                Case XperiosEnums.PaymentProviderEnum.WorldPay
+                Case Tortenix.Xperios.Core.DataEnums.PaymentProviderEnum.WorldPay
 
                     Return "World Pay"
 
-                Case XperiosEnums.PaymentProviderEnum.SagePay
+                Case Tortenix.Xperios.Core.DataEnums.PaymentProviderEnum.SagePay
 
                     Return "Sage Pay"
 
-                Case XperiosEnums.PaymentProviderEnum.StripeDirectDebit
+                Case Tortenix.Xperios.Core.DataEnums.PaymentProviderEnum.StripeDirectDebit
 
                     Return "Stripe Direct Debit"
 
-                Case XperiosEnums.PaymentProviderEnum.WorldPayGateway
+                Case Tortenix.Xperios.Core.DataEnums.PaymentProviderEnum.WorldPayGateway
 
                     Return "World Pay Gateway"
 
-                Case XperiosEnums.PaymentProviderEnum.CivicaIcon
+                Case Tortenix.Xperios.Core.DataEnums.PaymentProviderEnum.CivicaIcon
 
                     Return "Civica Icon"
 
-                Case XperiosEnums.PaymentProviderEnum.GlobalPayments
+                Case Tortenix.Xperios.Core.DataEnums.PaymentProviderEnum.GlobalPayments
 
                     Return "Global Payments"
 
-                Case XperiosEnums.PaymentProviderEnum.CivicaPaylink
+                Case Tortenix.Xperios.Core.DataEnums.PaymentProviderEnum.CivicaPaylink
 
                     Return "Civica Paylink"
 
-                Case XperiosEnums.PaymentProviderEnum.StripeCard
+                Case Tortenix.Xperios.Core.DataEnums.PaymentProviderEnum.StripeCard
 
                     Return "Stripe Card"
 
-                Case XperiosEnums.PaymentProviderEnum.ManualDD
+                Case Tortenix.Xperios.Core.DataEnums.PaymentProviderEnum.ManualDD
 
                     Return XperiosLanguage.GetLanguageString("ManualDD", "Manual Direct Debit")
 
@@ -534,7 +534,7 @@ Partial Public Class CustomerViewModel
                 ' For providers other than StripeCard this returns False directly without
                 ' consulting the base class, so the caller uses its default label.
                 Select Case Me.PaymentProvider
-                    Case XperiosEnums.PaymentProviderEnum.StripeCard
+                    Case Tortenix.Xperios.Core.DataEnums.PaymentProviderEnum.StripeCard
                         FormattedValue = XperiosLanguage.GetLanguageString("Stripe_PaymentProvider_Label",
                                                                                         "Publishable Key")
                         Return True
@@ -543,7 +543,7 @@ Partial Public Class CustomerViewModel
                 End Select
             Case "PaymentProviderClientKey"
                 Select Case Me.PaymentProvider
-                    Case XperiosEnums.PaymentProviderEnum.StripeCard
+                    Case Tortenix.Xperios.Core.DataEnums.PaymentProviderEnum.StripeCard
                         FormattedValue = XperiosLanguage.GetLanguageString("Stripe_PaymentProviderPassword_Label",
                                                                                         "Secret Key")
                         Return True
@@ -613,7 +613,7 @@ Partial Public Class CustomerViewModel
                     ' to any other provider blanks those three, overwriting anything already
                     ' typed.
                     Select Case Me.PaymentProvider
-                        Case XperiosEnums.PaymentProviderEnum.SagePay
+                        Case Tortenix.Xperios.Core.DataEnums.PaymentProviderEnum.SagePay
 
                             Me.PaymentProviderPassword = "<SAGEPAY_DEMO_PASSWORD>"
                             Me.PaymentProviderClientKey = "<SAGEPAY_DEMO_CLIENT_KEY>"
@@ -694,7 +694,7 @@ Partial Public Class CustomerViewModel
     Public Overrides Function BeforeUpdateUserCodeAsync() As Task(Of ServerReplyContext)
 
         Select Case Me.PaymentProvider
-            Case XperiosEnums.PaymentProviderEnum.SagePay
+            Case Tortenix.Xperios.Core.DataEnums.PaymentProviderEnum.SagePay
 
 
                 ' VB evaluates And before Or, so this is true when any one of the demo, evaluation
@@ -715,23 +715,23 @@ Partial Public Class CustomerViewModel
                 ' whether they are kept. A URL detail missing from that list is blanked again
                 ' here.
                 CleanPaymentProviderDetails(Models.CustomerModel.SagePayRequirments)
-            Case XperiosEnums.PaymentProviderEnum.ZendevioPay
+            Case Tortenix.Xperios.Core.DataEnums.PaymentProviderEnum.ZendevioPay
                 CleanPaymentProviderDetails(Models.CustomerModel.ZendevioPayRequirments)
-            Case XperiosEnums.PaymentProviderEnum.TortenixPay
+            Case Tortenix.Xperios.Core.DataEnums.PaymentProviderEnum.TortenixPay
                 CleanPaymentProviderDetails(Models.CustomerModel.TortenixPayRequirments)
-            Case XperiosEnums.PaymentProviderEnum.StripeCard
+            Case Tortenix.Xperios.Core.DataEnums.PaymentProviderEnum.StripeCard
                 CleanPaymentProviderDetails(Models.CustomerModel.StripeCardRequirments)
-            Case XperiosEnums.PaymentProviderEnum.CivicaIcon
+            Case Tortenix.Xperios.Core.DataEnums.PaymentProviderEnum.CivicaIcon
                 CleanPaymentProviderDetails(Models.CustomerModel.CivicaIconRequirments)
-            Case XperiosEnums.PaymentProviderEnum.CivicaPaylink
+            Case Tortenix.Xperios.Core.DataEnums.PaymentProviderEnum.CivicaPaylink
                 CleanPaymentProviderDetails(Models.CustomerModel.CivicaPaylinkRequirments)
-            Case XperiosEnums.PaymentProviderEnum.WorldPay
+            Case Tortenix.Xperios.Core.DataEnums.PaymentProviderEnum.WorldPay
                 CleanPaymentProviderDetails(Models.CustomerModel.WorldPayRequirments)
-            Case XperiosEnums.PaymentProviderEnum.WorldPayGateway
+            Case Tortenix.Xperios.Core.DataEnums.PaymentProviderEnum.WorldPayGateway
                 CleanPaymentProviderDetails(Models.CustomerModel.WorldPayGatewayRequirments)
-            Case XperiosEnums.PaymentProviderEnum.Pay360
+            Case Tortenix.Xperios.Core.DataEnums.PaymentProviderEnum.Pay360
                 CleanPaymentProviderDetails(Models.CustomerModel.Pay360Requirments)
-            Case XperiosEnums.PaymentProviderEnum.GovPay
+            Case Tortenix.Xperios.Core.DataEnums.PaymentProviderEnum.GovPay
                 CleanPaymentProviderDetails(Models.CustomerModel.GovPayRequirments)
             Case Else
                 ' Providers without a case here, such as None or ManualDD, pass an empty list, so
@@ -833,43 +833,43 @@ Partial Public Class CustomerViewModel
     Private Function PaymentProviderDetailRequired(ByVal PaymentProviderDetail As DataEnums.PaymentProviderDetailsEnum) As Boolean
 
         Select Case Me.PaymentProvider
-            Case XperiosEnums.PaymentProviderEnum.SagePay
+            Case Tortenix.Xperios.Core.DataEnums.PaymentProviderEnum.SagePay
 
                 Return Models.CustomerModel.SagePayRequirments.Contains(PaymentProviderDetail)
 
-            Case XperiosEnums.PaymentProviderEnum.ZendevioPay
+            Case Tortenix.Xperios.Core.DataEnums.PaymentProviderEnum.ZendevioPay
 
                 Return Models.CustomerModel.ZendevioPayRequirments.Contains(PaymentProviderDetail)
 
-            Case XperiosEnums.PaymentProviderEnum.TortenixPay
+            Case Tortenix.Xperios.Core.DataEnums.PaymentProviderEnum.TortenixPay
 
                 Return Models.CustomerModel.TortenixPayRequirments.Contains(PaymentProviderDetail)
 
-            Case XperiosEnums.PaymentProviderEnum.CivicaIcon
+            Case Tortenix.Xperios.Core.DataEnums.PaymentProviderEnum.CivicaIcon
 
                 Return Models.CustomerModel.CivicaIconRequirments.Contains(PaymentProviderDetail)
 
-            Case XperiosEnums.PaymentProviderEnum.CivicaPaylink
+            Case Tortenix.Xperios.Core.DataEnums.PaymentProviderEnum.CivicaPaylink
 
                 Return Models.CustomerModel.CivicaPaylinkRequirments.Contains(PaymentProviderDetail)
 
-            Case XperiosEnums.PaymentProviderEnum.WorldPay
+            Case Tortenix.Xperios.Core.DataEnums.PaymentProviderEnum.WorldPay
 
                 Return Models.CustomerModel.WorldPayRequirments.Contains(PaymentProviderDetail)
 
-            Case XperiosEnums.PaymentProviderEnum.WorldPayGateway
+            Case Tortenix.Xperios.Core.DataEnums.PaymentProviderEnum.WorldPayGateway
 
                 Return Models.CustomerModel.WorldPayGatewayRequirments.Contains(PaymentProviderDetail)
 
-            Case XperiosEnums.PaymentProviderEnum.StripeCard
+            Case Tortenix.Xperios.Core.DataEnums.PaymentProviderEnum.StripeCard
 
                 Return Models.CustomerModel.StripeCardRequirments.Contains(PaymentProviderDetail)
 
-            Case XperiosEnums.PaymentProviderEnum.Pay360
+            Case Tortenix.Xperios.Core.DataEnums.PaymentProviderEnum.Pay360
 
                 Return Models.CustomerModel.Pay360Requirments.Contains(PaymentProviderDetail)
 
-            Case XperiosEnums.PaymentProviderEnum.GovPay
+            Case Tortenix.Xperios.Core.DataEnums.PaymentProviderEnum.GovPay
 
                 Return Models.CustomerModel.GovPayRequirments.Contains(PaymentProviderDetail)
 

@@ -7,6 +7,11 @@ Imports Tortenix.Xperios.XperiosModuleEnums
 
 Partial Public Class DLAdjustmentViewModel
 
+    ' The modes the sharing-info fields below name: new, edit, label (read only) and invoice (list).
+    Private Const vmNewMode As ViewModeEnum = ViewModeEnum.AddMode
+    Private Const vmEditMode As ViewModeEnum = ViewModeEnum.EditMode
+    Private Const vmLabelMode As ViewModeEnum = ViewModeEnum.ViewMode
+    Private Const vmInvoiceMode As ViewModeEnum = ViewModeEnum.ListMode
 
 #Region "SharingInfo Properties"
     ''' <summary>

@@ -54,7 +54,7 @@ Public Class DLAdjustment_GenerateCreditsFromMissingLessonsViewModelCollection :
         Return New DLAdjustment_GenerateCreditsFromMissingLessonsViewModel(Me, True) With {.ItemModel = DLAdjustment_GenerateCreditsFromMissingLessonsModel}
     End Function
 
-    Public Async Function GetItemsAsync() As Task(Of Tortenix.Core.ServerModelListReplyContext(Of DLAdjustment_GenerateCreditsFromMissingLessonsModel))
+    Public Async Function GetItemsAsync() As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of DLAdjustment_GenerateCreditsFromMissingLessonsModel))
         ' Every call goes back to the server; nothing is cached between calls.
         Dim Reply = Await New DLAdjustmentProxy(Me.UseMaster, False).GenerateCreditsFromMissingLessonsAsync()
         ' The list is loaded before returning, and the reply is returned even on failure so
@@ -63,7 +63,7 @@ Public Class DLAdjustment_GenerateCreditsFromMissingLessonsViewModelCollection :
         Return Reply
     End Function
 
-    Private Async Function LoadListAsync(ByVal ServerReply As Tortenix.Core.ServerModelListReplyContext(Of DLAdjustment_GenerateCreditsFromMissingLessonsModel)) As Task
+    Private Async Function LoadListAsync(ByVal ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of DLAdjustment_GenerateCreditsFromMissingLessonsModel)) As Task
         ' On a failed reply the rows already shown are kept rather than cleared.
         If ServerReply.Success Then
             Me.VmList.Clear()

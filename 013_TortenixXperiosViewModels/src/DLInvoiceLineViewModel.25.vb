@@ -24,7 +24,7 @@ Public Partial Class DLInvoiceLineViewModel
 
     Public Overrides Async Function UpdateModelAsync(
         proxy As IDataProxy
-    ) As Task(Of Tortenix.Core.ServerReplyContext)
+    ) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
         ' VAT is recalculated before the state default and the base save, so the saved line
         ' carries current VAT values.
@@ -92,9 +92,9 @@ Public Partial Class DLInvoiceLineViewModel
     Public Overrides Async Function UpdateModelAsync(
         userAccountModel As UserAccountModel,
         proxy As IDataProxy
-    ) As Task(Of Tortenix.Core.ServerReplyContext)
+    ) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
-        Dim reply As Tortenix.Core.ServerReplyContext =
+        Dim reply As Tortenix.Xperios.Core.ServerReplyContext =
             Await BeforeUpdateUserCodeAsync()
 
         ' Each step returns the first failing reply, so Modified stays set and the edit is not

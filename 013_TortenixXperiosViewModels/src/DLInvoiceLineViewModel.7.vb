@@ -67,7 +67,7 @@ Partial Public Class DLInvoiceLineViewModel
         Get
             ' The designer gets fixed sample text, so layouts can be drawn without a loaded
             ' lookup.
-            If Entities.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "(BursaryDsc Value)"
             Else
                 ' Bursary1 and Bursary2 read separate lookups, and each has its own override keys.
@@ -154,7 +154,7 @@ Partial Public Class DLInvoiceLineViewModel
     <Core.VSEditor("tblBursary", "BursaryDsc", MaxLength:=50)>
     Public ReadOnly Property Bursary2_BursaryDsc As String
         Get
-            If Entities.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "(BursaryDsc Value)"
             Else
                 Dim item = Bursary2_BursaryLK
@@ -233,7 +233,7 @@ Partial Public Class DLInvoiceLineViewModel
     <Core.VSEditor("tblDiscountCode", "DiscountCode", MaxLength:=50)>
     Public ReadOnly Property DiscountCodeID_DiscountCode As String
         Get
-            If Entities.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "(DiscountCode Value)"
             Else
                 Dim item = DiscountCodeID_DiscountCodeLK
@@ -284,7 +284,7 @@ Partial Public Class DLInvoiceLineViewModel
     <Core.VSEditor("tblDiscountCode", "DiscountCodeDsc", MaxLength:=255)>
     Public ReadOnly Property DiscountCodeID_DiscountCodeDsc As String
         Get
-            If Entities.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "(DiscountCodeDsc Value)"
             Else
                 Dim item = DiscountCodeID_DiscountCodeLK
@@ -333,7 +333,7 @@ Partial Public Class DLInvoiceLineViewModel
     <Core.VSEditor("tblDiscountCode", "DiscountCodeType", MaxLength:=1)>
     Public ReadOnly Property DiscountCodeID_DiscountCodeType As String
         Get
-            If Entities.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 ' The design-mode sample "P" maps to "Percentage" in the formatted property, so
                 ' designers see a recognised value.
                 Return "P"
@@ -454,7 +454,7 @@ Partial Public Class DLInvoiceLineViewModel
         Get
             ' The design-mode sample is 1 rather than 0, so the field stays visible in the
             ' designer's Editing preview.
-            If Entities.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
                 Dim item = DiscountCodeID_DiscountCodeLK
@@ -521,7 +521,7 @@ Partial Public Class DLInvoiceLineViewModel
     Public ReadOnly Property DiscountCodeID_NoOfUses As Integer
         Get
             ' The design-mode sample of 1 avoids the zero case, which hides the field in Editing.
-            If Entities.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
                 Dim item = DiscountCodeID_DiscountCodeLK
@@ -573,7 +573,7 @@ Partial Public Class DLInvoiceLineViewModel
     Public ReadOnly Property DiscountCodeID_NoUsed As Integer
         Get
             ' A non-zero sample keeps the field visible under the Editing rule below.
-            If Entities.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return 1
             Else
                 Dim item = DiscountCodeID_DiscountCodeLK
@@ -624,7 +624,7 @@ Partial Public Class DLInvoiceLineViewModel
     <Core.VSEditor("tblDiscountCode", "Email", MaxLength:=100)>
     Public ReadOnly Property DiscountCodeID_Email As String
         Get
-            If Entities.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "(Email Value)"
             Else
                 Dim item = DiscountCodeID_DiscountCodeLK
@@ -673,7 +673,7 @@ Partial Public Class DLInvoiceLineViewModel
     <Core.VSEditor("tblDiscountCode", "ServiceType")>
     Public ReadOnly Property DiscountCodeID_ServiceType As System.Nullable(Of System.Guid)
         Get
-            If Entities.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
                 Dim item = DiscountCodeID_DiscountCodeLK
@@ -723,7 +723,7 @@ Partial Public Class DLInvoiceLineViewModel
     <Core.VSEditor("tblDiscountCode", "ActivitySection")>
     Public ReadOnly Property DiscountCodeID_ActivitySection As System.Nullable(Of System.Guid)
         Get
-            If Entities.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
                 Dim item = DiscountCodeID_DiscountCodeLK
@@ -772,7 +772,7 @@ Partial Public Class DLInvoiceLineViewModel
     <Core.VSEditor("tblDiscountCode", "ActivityLevel")>
     Public ReadOnly Property DiscountCodeID_ActivityLevel As System.Nullable(Of System.Guid)
         Get
-            If Entities.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
                 Dim item = DiscountCodeID_DiscountCodeLK
@@ -821,7 +821,7 @@ Partial Public Class DLInvoiceLineViewModel
     <Core.VSEditor("tblDiscountCode", "Audition")>
     Public ReadOnly Property DiscountCodeID_Audition As System.Nullable(Of System.Guid)
         Get
-            If Entities.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
                 Dim item = DiscountCodeID_DiscountCodeLK
@@ -870,7 +870,7 @@ Partial Public Class DLInvoiceLineViewModel
     <Core.VSEditor("tblDiscountCode", "ExamSession")>
     Public ReadOnly Property DiscountCodeID_ExamSession As System.Nullable(Of System.Guid)
         Get
-            If Entities.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
                 Dim item = DiscountCodeID_DiscountCodeLK
@@ -919,7 +919,7 @@ Partial Public Class DLInvoiceLineViewModel
     <Core.VSEditor("tblDiscountCode", "EventID")>
     Public ReadOnly Property DiscountCodeID_EventID As System.Nullable(Of System.Guid)
         Get
-            If Entities.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
                 Dim item = DiscountCodeID_DiscountCodeLK
@@ -1011,7 +1011,7 @@ Partial Public Class DLInvoiceLineViewModel
     <Core.VSEditor("tblDLInvoiceLine", "TransID")>
     Public ReadOnly Property SubsidyTransLineID_TransID As System.Guid
         Get
-            If Entities.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
             Else
                 Dim item = SubsidyTransLineID_DLInvoiceLineLK

@@ -64,13 +64,4 @@ Partial Public Class DLInvoiceViewModel
         ' is one.
         If Me.ParentCollection IsNot Nothing AndAlso Me.ParentCollection.ParentUpdateableViewModel IsNot Nothing Then Me.ParentCollection.ParentUpdateableViewModel.RefreshToolBar(ForceRefresh)
     End Sub
-    Public Overrides Function FilterLookup(Of T As ILKBaseViewModel)(LKName As String, LKList As System.Collections.Generic.List(Of T)) As System.Collections.Generic.List(Of T)
-        Select Case LKName
-            Case "AcademicYearTerm"
-                ' Only the term lookup is filtered here; all others use the base filtering.
-                Return LKList.Where(AddressOf AcademicYearTermFilter(Of T)).ToList
-            Case Else
-                Return MyBase.FilterLookup(LKName, LKList)
-        End Select
-    End Function
 End Class

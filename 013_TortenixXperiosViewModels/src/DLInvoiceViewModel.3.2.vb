@@ -1,5 +1,5 @@
 Imports Tortenix.Core
-Imports Tortenix.Core.ServerReplyContext
+Imports Tortenix.Xperios.Core.ServerReplyContext
 Imports Tortenix.Core.ViewModels
 Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.DataProxy

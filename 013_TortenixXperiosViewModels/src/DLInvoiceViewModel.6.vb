@@ -11,6 +11,11 @@ Imports Tortenix.Xperios.Models
 Public Partial Class DLInvoiceViewModel
     Inherits ContactLedgerViewModel
 
+    ' Debug output of each debtor field read (compiled out of builds without the DEBUG symbol).
+    Private Sub LOGDebug(Sender As Object, PropertyName As String, Message As String)
+        System.Diagnostics.Debug.WriteLine(Sender.GetType().Name & "." & PropertyName & " " & Message)
+    End Sub
+
 #Region "Custom Property Code"
 
 #End Region ' "Custom Property Code"

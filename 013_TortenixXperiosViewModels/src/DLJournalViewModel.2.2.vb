@@ -42,40 +42,6 @@ Partial Public Class DLJournalViewModel
 
 #Region " Constructor "
 
-    ''' <summary>
-    ''' The parent, model and lookup references are set before InitialiseViewModel runs, so
-    ''' initialisation can use them. Attaching adds this item to the parent's VmList before
-    ''' initialisation.
-    ''' </summary>
-    Public Sub New(ByVal ParentCollection As ContactLedgerViewModelCollection,
-                   ByVal Attach As Boolean,
-                   ByVal ItemModel As Tortenix.Core.IBaseModel,
-                   Optional ByVal LKViewModel As Tortenix.Core.ViewModels.ILKBaseViewModel = Nothing,
-                   Optional ByVal ComplexViewModel As Boolean = True)
-
-        '' Set parent referances
-        Me.ParentListCollection = ParentCollection
-        Me.ItemModelBase = ItemModel
-        ' A non-Nothing lookup view model here makes EnsureItemLoadedAsync skip the fetch.
-        Me.LKViewModel = LKViewModel
-
-        '' Set Attached Property
-        Me.Attached = Attach
-        ' ComplexViewModel decides whether GetItemAsync may load at all and whether loading by
-        ' ID forces the full dependants mask.
-        Me.ComplexViewModel = ComplexViewModel
-
-        '' Attach to Parent ViewModel
-        If Attach Then Me.ParentCollection.VmList.Add(Me)
-
-        '' Set Description of ItemType
-        Me.ItemTypeDsc = "DLJournals"
-
-        '' Initialise the ViewModel
-        InitialiseViewModel()
-
-    End Sub
-
 #End Region
 
 #Region " GetItemAsync "
@@ -97,10 +63,6 @@ Partial Public Class DLJournalViewModel
 #End Region
 
 #Region " UpdateLKDataAsync "
-
-    Public Async Function UpdateLKDataAsync(ByVal DLJournalProxy As Tortenix.Xperios.DataProxy.DLJournalProxy) As Task
-
-    End Function
 
 #End Region
 

@@ -119,7 +119,7 @@ Partial Public Class DLReceiptViewModel
                     ' With no user rule, a field is hidden only in the _Unknown view mode and only
                     ' when it is empty. Every other view mode shows it, empty or not.
                     Select Case ViewMode
-                        Case Models.DLReceiptModel.EditModeEnum._Unknown
+                        Case ViewModeEnum._Unknown
                             ' In Visual Basic, comparing a string to "" with = treats Nothing as
                             ' equal to "". A missing debtor record and a blank contact name both
                             ' hide the field here.
@@ -173,7 +173,7 @@ Partial Public Class DLReceiptViewModel
                     Select Case ViewMode
                         ' No branch applies in _Unknown mode. A Boolean has no empty value to
                         ' test, so with no user rule this field is shown in every view mode.
-                        Case Models.DLReceiptModel.EditModeEnum._Unknown
+                        Case ViewModeEnum._Unknown
 
                     End Select
                     Return True
@@ -216,7 +216,7 @@ Partial Public Class DLReceiptViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Models.DLReceiptModel.EditModeEnum._Unknown
+                        Case ViewModeEnum._Unknown
                             ' For this Integer field, 0 counts as empty, so a category of 0 is
                             ' hidden in _Unknown mode when no user rule is set.
                             If Debtor_ContactCategory = 0 Then
@@ -264,7 +264,7 @@ Partial Public Class DLReceiptViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Models.DLReceiptModel.EditModeEnum._Unknown
+                        Case ViewModeEnum._Unknown
                             If Debtor_Title = "" Then
                                 Return False
                             Else
@@ -309,7 +309,7 @@ Partial Public Class DLReceiptViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Models.DLReceiptModel.EditModeEnum._Unknown
+                        Case ViewModeEnum._Unknown
                             ' Same rule as ContactName. A first name that is Nothing is treated as
                             ' empty.
                             If Debtor_FirstName = "" Then
@@ -356,7 +356,7 @@ Partial Public Class DLReceiptViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Models.DLReceiptModel.EditModeEnum._Unknown
+                        Case ViewModeEnum._Unknown
                             If Debtor_LastName = "" Then
                                 Return False
                             Else
@@ -401,7 +401,7 @@ Partial Public Class DLReceiptViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Models.DLReceiptModel.EditModeEnum._Unknown
+                        Case ViewModeEnum._Unknown
                             ' Address lines are tested one by one, so a blank AddressLine2 can
                             ' hide on its own while AddressLine1 stays visible.
                             If Debtor_AddressLine1 = "" Then
@@ -448,7 +448,7 @@ Partial Public Class DLReceiptViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Models.DLReceiptModel.EditModeEnum._Unknown
+                        Case ViewModeEnum._Unknown
                             If Debtor_AddressLine2 = "" Then
                                 Return False
                             Else
@@ -493,7 +493,7 @@ Partial Public Class DLReceiptViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Models.DLReceiptModel.EditModeEnum._Unknown
+                        Case ViewModeEnum._Unknown
                             If Debtor_Town = "" Then
                                 Return False
                             Else
@@ -538,7 +538,7 @@ Partial Public Class DLReceiptViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Models.DLReceiptModel.EditModeEnum._Unknown
+                        Case ViewModeEnum._Unknown
                             If Debtor_County = "" Then
                                 Return False
                             Else
@@ -583,7 +583,7 @@ Partial Public Class DLReceiptViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Models.DLReceiptModel.EditModeEnum._Unknown
+                        Case ViewModeEnum._Unknown
                             ' Same empty rule applied to the post code.
                             If Debtor_PostCode = "" Then
                                 Return False
@@ -629,7 +629,7 @@ Partial Public Class DLReceiptViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Models.DLReceiptModel.EditModeEnum._Unknown
+                        Case ViewModeEnum._Unknown
                             ' Email and FinanceEmail are tested separately. A blank one hides
                             ' without affecting the other.
                             If Debtor_Email = "" Then
@@ -676,7 +676,7 @@ Partial Public Class DLReceiptViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Models.DLReceiptModel.EditModeEnum._Unknown
+                        Case ViewModeEnum._Unknown
                             If Debtor_FinanceEmail = "" Then
                                 Return False
                             Else
@@ -721,7 +721,7 @@ Partial Public Class DLReceiptViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Models.DLReceiptModel.EditModeEnum._Unknown
+                        Case ViewModeEnum._Unknown
                             ' Same empty rule applied to the mobile number.
                             If Debtor_Mobile1 = "" Then
                                 Return False
@@ -767,7 +767,7 @@ Partial Public Class DLReceiptViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Models.DLReceiptModel.EditModeEnum._Unknown
+                        Case ViewModeEnum._Unknown
                             ' Same empty rule applied to the land line.
                             If Debtor_LandLine1 = "" Then
                                 Return False
@@ -816,7 +816,7 @@ Partial Public Class DLReceiptViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Models.DLReceiptModel.EditModeEnum._Unknown
+                        Case ViewModeEnum._Unknown
                             ' Guid? has no blank text value, so Nothing is the empty case for this
                             ' field.
                             If Debtor_ZendevioContactID Is Nothing Then
@@ -866,7 +866,7 @@ Partial Public Class DLReceiptViewModel
                     Select Case ViewMode
                         ' As with Individual, this Boolean is shown in every view mode when no
                         ' user rule is set.
-                        Case Models.DLReceiptModel.EditModeEnum._Unknown
+                        Case ViewModeEnum._Unknown
 
                     End Select
                     Return True
@@ -900,7 +900,7 @@ Partial Public Class DLReceiptViewModel
                     Select Case ViewMode
                         ' No empty test applies here, so with no user rule Archive is shown in
                         ' every view mode.
-                        Case Models.DLReceiptModel.EditModeEnum._Unknown
+                        Case ViewModeEnum._Unknown
 
                     End Select
                     Return True

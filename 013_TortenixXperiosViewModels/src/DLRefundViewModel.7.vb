@@ -40,8 +40,6 @@ Partial Public Class DLRefundViewModel
         End Get
     End Property
 
-    Private CommonTaskViewModel As CommonTaskViewModel = Nothing
-
 
 
 

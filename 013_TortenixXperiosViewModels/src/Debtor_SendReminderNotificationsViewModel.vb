@@ -115,7 +115,7 @@ Partial Public Class Debtor_SendReminderNotificationsViewModel
       ' default.
       Done = UserGetLabelDsc(NameOf(BusinessName), LabelString)
 
-      If Not Done Then LabelString = [Shared].ViewModels.XperiosLanguage.GetLanguageString(NameOf(BusinessName), "Business Name")
+      If Not Done Then LabelString = XperiosLanguage.GetLanguageString(NameOf(BusinessName), "Business Name")
       Return LabelString
     End Get
   End Property
@@ -192,7 +192,7 @@ Partial Public Class Debtor_SendReminderNotificationsViewModel
       LabelString = ""
       Done = UserGetLabelDsc(NameOf(BusinessTelNo), LabelString)
 
-      If Not Done Then LabelString = [Shared].ViewModels.XperiosLanguage.GetLanguageString(NameOf(BusinessTelNo), "Business Tel No")
+      If Not Done Then LabelString = XperiosLanguage.GetLanguageString(NameOf(BusinessTelNo), "Business Tel No")
       Return LabelString
     End Get
   End Property
@@ -260,7 +260,7 @@ Partial Public Class Debtor_SendReminderNotificationsViewModel
       LabelString = ""
       Done = UserGetLabelDsc(NameOf(ContactName), LabelString)
 
-      If Not Done Then LabelString = [Shared].ViewModels.XperiosLanguage.GetLanguageString(NameOf(ContactName), "Contact Name")
+      If Not Done Then LabelString = XperiosLanguage.GetLanguageString(NameOf(ContactName), "Contact Name")
       Return LabelString
     End Get
   End Property
@@ -331,7 +331,7 @@ Partial Public Class Debtor_SendReminderNotificationsViewModel
       LabelString = ""
       Done = UserGetLabelDsc(NameOf(Debtor), LabelString)
 
-      If Not Done Then LabelString = [Shared].ViewModels.XperiosLanguage.GetLanguageString(NameOf(Debtor), "Debtor")
+      If Not Done Then LabelString = XperiosLanguage.GetLanguageString(NameOf(Debtor), "Debtor")
       Return LabelString
     End Get
   End Property
@@ -404,7 +404,7 @@ Partial Public Class Debtor_SendReminderNotificationsViewModel
       LabelString = ""
       Done = UserGetLabelDsc(NameOf(DueDays), LabelString)
 
-      If Not Done Then LabelString = [Shared].ViewModels.XperiosLanguage.GetLanguageString(NameOf(DueDays), "Due Days")
+      If Not Done Then LabelString = XperiosLanguage.GetLanguageString(NameOf(DueDays), "Due Days")
       Return LabelString
     End Get
   End Property
@@ -503,7 +503,7 @@ Partial Public Class Debtor_SendReminderNotificationsViewModel
       LabelString = ""
       Done = UserGetLabelDsc(NameOf(Email), LabelString)
 
-      If Not Done Then LabelString = [Shared].ViewModels.XperiosLanguage.GetLanguageString(NameOf(Email), "Email")
+      If Not Done Then LabelString = XperiosLanguage.GetLanguageString(NameOf(Email), "Email")
       Return LabelString
     End Get
   End Property
@@ -571,7 +571,7 @@ Partial Public Class Debtor_SendReminderNotificationsViewModel
       LabelString = ""
       Done = UserGetLabelDsc(NameOf(FinanceEmail), LabelString)
 
-      If Not Done Then LabelString = [Shared].ViewModels.XperiosLanguage.GetLanguageString(NameOf(FinanceEmail), "Finance Email")
+      If Not Done Then LabelString = XperiosLanguage.GetLanguageString(NameOf(FinanceEmail), "Finance Email")
       Return LabelString
     End Get
   End Property
@@ -639,7 +639,7 @@ Partial Public Class Debtor_SendReminderNotificationsViewModel
       LabelString = ""
       Done = UserGetLabelDsc(NameOf(FirstName), LabelString)
 
-      If Not Done Then LabelString = [Shared].ViewModels.XperiosLanguage.GetLanguageString(NameOf(FirstName), "First Name")
+      If Not Done Then LabelString = XperiosLanguage.GetLanguageString(NameOf(FirstName), "First Name")
       Return LabelString
     End Get
   End Property
@@ -707,7 +707,7 @@ Partial Public Class Debtor_SendReminderNotificationsViewModel
       LabelString = ""
       Done = UserGetLabelDsc(NameOf(FromEmail), LabelString)
 
-      If Not Done Then LabelString = [Shared].ViewModels.XperiosLanguage.GetLanguageString(NameOf(FromEmail), "From Email")
+      If Not Done Then LabelString = XperiosLanguage.GetLanguageString(NameOf(FromEmail), "From Email")
       Return LabelString
     End Get
   End Property
@@ -777,7 +777,7 @@ Partial Public Class Debtor_SendReminderNotificationsViewModel
       LabelString = ""
       Done = UserGetLabelDsc(NameOf(Individual), LabelString)
 
-      If Not Done Then LabelString = [Shared].ViewModels.XperiosLanguage.GetLanguageString(NameOf(Individual), "Individual")
+      If Not Done Then LabelString = XperiosLanguage.GetLanguageString(NameOf(Individual), "Individual")
       Return LabelString
     End Get
   End Property
@@ -843,7 +843,7 @@ Partial Public Class Debtor_SendReminderNotificationsViewModel
       LabelString = ""
       Done = UserGetLabelDsc(NameOf(LastName), LabelString)
 
-      If Not Done Then LabelString = [Shared].ViewModels.XperiosLanguage.GetLanguageString(NameOf(LastName), "Last Name")
+      If Not Done Then LabelString = XperiosLanguage.GetLanguageString(NameOf(LastName), "Last Name")
       Return LabelString
     End Get
   End Property
@@ -911,7 +911,7 @@ Partial Public Class Debtor_SendReminderNotificationsViewModel
       LabelString = ""
       Done = UserGetLabelDsc(NameOf(Narrative), LabelString)
 
-      If Not Done Then LabelString = [Shared].ViewModels.XperiosLanguage.GetLanguageString(NameOf(Narrative), "Narrative")
+      If Not Done Then LabelString = XperiosLanguage.GetLanguageString(NameOf(Narrative), "Narrative")
       Return LabelString
     End Get
   End Property
@@ -995,7 +995,7 @@ Partial Public Class Debtor_SendReminderNotificationsViewModel
       LabelString = ""
       Done = UserGetLabelDsc(NameOf(PaidValue), LabelString)
 
-      If Not Done Then LabelString = [Shared].ViewModels.XperiosLanguage.GetLanguageString(NameOf(PaidValue), "Paid Value")
+      If Not Done Then LabelString = XperiosLanguage.GetLanguageString(NameOf(PaidValue), "Paid Value")
       Return LabelString
     End Get
   End Property
@@ -1065,7 +1065,7 @@ Partial Public Class Debtor_SendReminderNotificationsViewModel
       LabelString = ""
       Done = UserGetLabelDsc(NameOf(ReplyEmail), LabelString)
 
-      If Not Done Then LabelString = [Shared].ViewModels.XperiosLanguage.GetLanguageString(NameOf(ReplyEmail), "Reply Email")
+      If Not Done Then LabelString = XperiosLanguage.GetLanguageString(NameOf(ReplyEmail), "Reply Email")
       Return LabelString
     End Get
   End Property
@@ -1152,7 +1152,7 @@ Partial Public Class Debtor_SendReminderNotificationsViewModel
       LabelString = ""
       Done = UserGetLabelDsc(NameOf(TransDate), LabelString)
 
-      If Not Done Then LabelString = [Shared].ViewModels.XperiosLanguage.GetLanguageString(NameOf(TransDate), "Trans Date")
+      If Not Done Then LabelString = XperiosLanguage.GetLanguageString(NameOf(TransDate), "Trans Date")
       Return LabelString
     End Get
   End Property
@@ -1222,7 +1222,7 @@ Partial Public Class Debtor_SendReminderNotificationsViewModel
       LabelString = ""
       Done = UserGetLabelDsc(NameOf(TransID), LabelString)
 
-      If Not Done Then LabelString = [Shared].ViewModels.XperiosLanguage.GetLanguageString(NameOf(TransID), "Trans ID")
+      If Not Done Then LabelString = XperiosLanguage.GetLanguageString(NameOf(TransID), "Trans ID")
       Return LabelString
     End Get
   End Property
@@ -1291,7 +1291,7 @@ Partial Public Class Debtor_SendReminderNotificationsViewModel
       LabelString = ""
       Done = UserGetLabelDsc(NameOf(TransNo), LabelString)
 
-      If Not Done Then LabelString = [Shared].ViewModels.XperiosLanguage.GetLanguageString(NameOf(TransNo), "Trans No")
+      If Not Done Then LabelString = XperiosLanguage.GetLanguageString(NameOf(TransNo), "Trans No")
       Return LabelString
     End Get
   End Property
@@ -1372,7 +1372,7 @@ Partial Public Class Debtor_SendReminderNotificationsViewModel
       LabelString = ""
       Done = UserGetLabelDsc(NameOf(TransValue), LabelString)
 
-      If Not Done Then LabelString = [Shared].ViewModels.XperiosLanguage.GetLanguageString(NameOf(TransValue), "Trans Value")
+      If Not Done Then LabelString = XperiosLanguage.GetLanguageString(NameOf(TransValue), "Trans Value")
       Return LabelString
     End Get
   End Property

@@ -79,7 +79,7 @@ Partial Public Class Debtor_UpdateLastPaymentReminderViewModel
             ' A label from user code takes precedence over the language file.
             If Me.UserGetLabelDsc("LinesUpdated", Layout) Then Return Layout
             'check language file
-            Return Xperios.[Shared].ViewModels.XperiosLanguage.GetLanguageString("LinesUpdated", "Lines Updated")
+            Return XperiosLanguage.GetLanguageString("LinesUpdated", "Lines Updated")
         End Get
     End Property
 

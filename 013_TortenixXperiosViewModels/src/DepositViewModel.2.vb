@@ -71,7 +71,7 @@ Partial Public Class DepositViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataView.ViewMode.ViewModeEnum.View Then
+                    If Me.ViewMode = ViewModeEnum.View Then
                         ' Comparing a Date with Nothing compares it with Date.MinValue. A
                         ' missing link and a stored MinValue therefore both hide the field in
                         ' view mode.
@@ -141,7 +141,7 @@ Partial Public Class DepositViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataView.ViewMode.ViewModeEnum.View Then
+                    If Me.ViewMode = ViewModeEnum.View Then
                         ' Nothing compared with a Decimal means 0. A genuine zero amount is
                         ' hidden in view mode exactly as a missing link is.
                         If CardTransaction_TransValue = Nothing Then
@@ -188,7 +188,7 @@ Partial Public Class DepositViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataView.ViewMode.ViewModeEnum.View Then
+                    If Me.ViewMode = ViewModeEnum.View Then
                         ' Is Nothing on a Guid? checks only for a missing value. Any stored
                         ' Guid keeps the field visible.
                         If CardTransaction_InvoiceTransID Is Nothing Then
@@ -235,7 +235,7 @@ Partial Public Class DepositViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataView.ViewMode.ViewModeEnum.View Then
+                    If Me.ViewMode = ViewModeEnum.View Then
                         If CardTransaction_PaymentScheduleLine Is Nothing Then
                             CardTransaction_PaymentScheduleLine_Visible = False
                         Else
@@ -282,7 +282,7 @@ Partial Public Class DepositViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataView.ViewMode.ViewModeEnum.View Then
+                    If Me.ViewMode = ViewModeEnum.View Then
                         ' VB's string = treats Nothing and "" as equal. A missing link, a null
                         ' column and an empty string all hide the field in view mode.
                         If CardTransaction_CardTransRef = "" Then
@@ -329,7 +329,7 @@ Partial Public Class DepositViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataView.ViewMode.ViewModeEnum.View Then
+                    If Me.ViewMode = ViewModeEnum.View Then
                         If CardTransaction_AuthorisationCode = "" Then
                             CardTransaction_AuthorisationCode_Visible = False
                         Else
@@ -378,7 +378,7 @@ Partial Public Class DepositViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataView.ViewMode.ViewModeEnum.View Then
+                    If Me.ViewMode = ViewModeEnum.View Then
                         If CardTransaction_SecurityKey = "" Then
                             CardTransaction_SecurityKey_Visible = False
                         Else
@@ -423,7 +423,7 @@ Partial Public Class DepositViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataView.ViewMode.ViewModeEnum.View Then
+                    If Me.ViewMode = ViewModeEnum.View Then
                         If CardTransaction_CustomerRef = "" Then
                             CardTransaction_CustomerRef_Visible = False
                         Else
@@ -472,7 +472,7 @@ Partial Public Class DepositViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataView.ViewMode.ViewModeEnum.View Then
+                    If Me.ViewMode = ViewModeEnum.View Then
                         If CardTransaction_Last4Digits = "" Then
                             CardTransaction_Last4Digits_Visible = False
                         Else
@@ -517,7 +517,7 @@ Partial Public Class DepositViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataView.ViewMode.ViewModeEnum.View Then
+                    If Me.ViewMode = ViewModeEnum.View Then
                         If CardTransaction_CardType = "" Then
                             CardTransaction_CardType_Visible = False
                         Else
@@ -566,7 +566,7 @@ Partial Public Class DepositViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataView.ViewMode.ViewModeEnum.View Then
+                    If Me.ViewMode = ViewModeEnum.View Then
                         If CardTransaction_Expires = "" Then
                             CardTransaction_Expires_Visible = False
                         Else
@@ -639,7 +639,7 @@ Partial Public Class DepositViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataView.ViewMode.ViewModeEnum.View Then
+                    If Me.ViewMode = ViewModeEnum.View Then
                         ' This tests the raw code, not the formatted text. An unrecognised
                         ' code stays visible in view mode even though
                         ' CardTransaction_Status_Formatted shows it blank.
@@ -742,7 +742,7 @@ Partial Public Class DepositViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataView.ViewMode.ViewModeEnum.View Then
+                    If Me.ViewMode = ViewModeEnum.View Then
                         If CardTransaction_StatusDetail = "" Then
                             CardTransaction_StatusDetail_Visible = False
                         Else
@@ -833,7 +833,7 @@ Partial Public Class DepositViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataView.ViewMode.ViewModeEnum.View Then
+                    If Me.ViewMode = ViewModeEnum.View Then
                         ' A refunded value of exactly 0 counts as empty and is hidden in view
                         ' mode, the same as a missing refund link.
                         If RefundCardTransaction_RefundedValue = Nothing Then
@@ -931,7 +931,7 @@ Partial Public Class DepositViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataView.ViewMode.ViewModeEnum.View Then
+                    If Me.ViewMode = ViewModeEnum.View Then
                         If RefundCardTransaction_StatusDetail = "" Then
                             RefundCardTransaction_StatusDetail_Visible = False
                         Else
@@ -978,7 +978,7 @@ Partial Public Class DepositViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataView.ViewMode.ViewModeEnum.View Then
+                    If Me.ViewMode = ViewModeEnum.View Then
                         ' Only a missing parent reference hides this in view mode. It is also
                         ' Nothing whenever the refund link itself is Nothing.
                         If RefundCardTransaction_ParentCardTransaction Is Nothing Then

@@ -20,7 +20,7 @@ Partial Public Class DiaryViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' In any mode other than View the field is always shown so it can be
                     ' edited. Only read-only viewing hides empty values.
-                    If ViewMode <> ViewModes.ViewModeEnum.View Then Return True
+                    If ViewMode <> ViewModeEnum.View Then Return True
                     If CentreID Is Nothing Then
                         Return False
                     Else
@@ -166,7 +166,7 @@ Partial Public Class DiaryViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' In View mode an unset booking is hidden. Any other mode shows it so it
                     ' can be filled in.
-                    If ViewMode <> ViewModes.ViewModeEnum.View Then Return True
+                    If ViewMode <> ViewModeEnum.View Then Return True
                     If Me.ConsultationEventBooking Is Nothing Then
                         Return False
                     Else
@@ -291,7 +291,7 @@ Partial Public Class DiaryViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode <> ViewModes.ViewModeEnum.View Then Return True
+                    If ViewMode <> ViewModeEnum.View Then Return True
                     If Me.ConsultationEventSession Is Nothing Then
                         Return False
                     Else
@@ -402,7 +402,7 @@ Partial Public Class DiaryViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode <> ViewModes.ViewModeEnum.View Then Return True
+                    If ViewMode <> ViewModeEnum.View Then Return True
                     If Me.ContactCategory = 0 Then
                         Return False
                     Else
@@ -505,7 +505,7 @@ Partial Public Class DiaryViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode <> ViewModes.ViewModeEnum.View Then Return True
+                    If ViewMode <> ViewModeEnum.View Then Return True
                     ' In view mode a Cost of exactly 0 counts as empty and is hidden. A
                     ' non-zero cost, including a negative one, is shown.
                     If Me.Cost = 0 Then
@@ -643,7 +643,7 @@ Partial Public Class DiaryViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode <> ViewModes.ViewModeEnum.View Then Return True
+                    If ViewMode <> ViewModeEnum.View Then Return True
                     If Me.CreditProcessed Is Nothing Then
                         Return False
                     Else
@@ -773,7 +773,7 @@ Partial Public Class DiaryViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode <> ViewModes.ViewModeEnum.View Then Return True
+                    If ViewMode <> ViewModeEnum.View Then Return True
                     If Me.CustomerConfirmed Is Nothing Then
                         Return False
                     Else
@@ -903,7 +903,7 @@ Partial Public Class DiaryViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode <> ViewModes.ViewModeEnum.View Then Return True
+                    If ViewMode <> ViewModeEnum.View Then Return True
                     If Me.CustomerDisputed Is Nothing Then
                         Return False
                     Else
@@ -990,7 +990,7 @@ Partial Public Class DiaryViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode <> ViewModes.ViewModeEnum.View Then Return True
+                    If ViewMode <> ViewModeEnum.View Then Return True
                     ' In VB a Nothing string compares equal to "", so both a missing reason
                     ' and an empty one hide the field in view mode.
                     If Me.CustomerDisputedReason = "" Then

@@ -44,7 +44,7 @@ Partial Public Class DiaryViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case XperiosEnums.ViewModeEnum.ContentView
+                        Case ViewModeEnum.ContentView
                             ' Visual Basic string equality treats Nothing as equal to "". This
                             ' test therefore hides the field in ContentView both for a blank
                             ' county and for a Nothing value.
@@ -92,7 +92,7 @@ Partial Public Class DiaryViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case XperiosEnums.ViewModeEnum.ContentView
+                        Case ViewModeEnum.ContentView
                             ' When the teacher lookup is missing, the getter returns Nothing.
                             ' That compares equal to "", so the missing lookup hides the field
                             ' here just as a blank post code does.
@@ -135,7 +135,7 @@ Partial Public Class DiaryViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case XperiosEnums.ViewModeEnum.ContentView
+                        Case ViewModeEnum.ContentView
                             ' The getter returns Nothing when the teacher lookup is missing or
                             ' the stored ID is null, and either case hides the field in
                             ' ContentView. Design mode returns a Guid value rather than
@@ -225,7 +225,7 @@ Partial Public Class DiaryViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case XperiosEnums.ViewModeEnum.ContentView
+                        Case ViewModeEnum.ContentView
                             ' A blank description and a missing contract lookup both hide this
                             ' field in ContentView, because Nothing compares equal to "".
                             If TeacherContract_TeacherContractDsc = "" Then Return False
@@ -465,7 +465,7 @@ Partial Public Class DiaryViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case XperiosEnums.ViewModeEnum.ContentView
+                        Case ViewModeEnum.ContentView
                             ' Nullable Guid, so this test catches both a missing applicant
                             ' lookup and an applicant with no pupil. Either hides the field in
                             ' ContentView.
@@ -508,7 +508,7 @@ Partial Public Class DiaryViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case XperiosEnums.ViewModeEnum.ContentView
+                        Case ViewModeEnum.ContentView
                             ' As with PupilID, a null booker and a missing applicant lookup
                             ' are both hidden in ContentView. Outside ContentView the field is
                             ' shown even when empty.
@@ -630,7 +630,7 @@ Partial Public Class DiaryViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case XperiosEnums.ViewModeEnum.ContentView
+                        Case ViewModeEnum.ContentView
                             ' The value is a nullable Guid, so a null debtor and a missing
                             ' applicant lookup both hide the field in ContentView.
                             If TuitionApplicant_Debtor Is Nothing Then Return False
@@ -672,7 +672,7 @@ Partial Public Class DiaryViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case XperiosEnums.ViewModeEnum.ContentView
+                        Case ViewModeEnum.ContentView
                             ' The value is a nullable Guid, so the field is hidden in
                             ' ContentView both when no activity plan is set and when the
                             ' applicant lookup is missing.
@@ -734,7 +734,7 @@ Partial Public Class DiaryViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case XperiosEnums.ViewModeEnum.ContentView
+                        Case ViewModeEnum.ContentView
                             ' Date is a value type, so a missing applicant lookup makes the
                             ' getter return Date.MinValue, and this comparison with Nothing is
                             ' then True. The field is hidden in ContentView whenever the
@@ -779,7 +779,7 @@ Partial Public Class DiaryViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case XperiosEnums.ViewModeEnum.ContentView
+                        Case ViewModeEnum.ContentView
                             ' Nothing from a missing applicant lookup compares equal to "", so
                             ' the field is hidden in ContentView exactly as for a blank
                             ' reference.

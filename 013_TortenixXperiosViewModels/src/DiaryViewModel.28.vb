@@ -25,7 +25,7 @@ Partial Public Class DiaryViewModel
                     ' record does not fill the screen with bare labels. Every other mode shows
                     ' the field whether or not it is empty.
                     Select Case ViewMode
-                        Case Core.ViewModelStateEnum.Blank
+                        Case ViewModeEnum.Blank
                             ' The lookup object is reached through the null-conditional, so a
                             ' missing lookup also hides this field in Blank mode.
                             If (TuitionApplicant_Term6InvoiceLineID Is Nothing) Then
@@ -92,7 +92,7 @@ Partial Public Class DiaryViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.ViewModelStateEnum.Blank
+                        Case ViewModeEnum.Blank
                             ' VB string equality treats Nothing as equal to "". So a missing
                             ' lookup and an empty class both hide the field in Blank mode.
                             If (TuitionApplicant_PupilSchoolClass = "") Then
@@ -149,7 +149,7 @@ Partial Public Class DiaryViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.ViewModelStateEnum.Blank
+                        Case ViewModeEnum.Blank
                             ' A Guid? has no empty-string form, so only Nothing counts as
                             ' blank.
                             If (TuitionApplicant_Gender Is Nothing) Then
@@ -204,7 +204,7 @@ Partial Public Class DiaryViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.ViewModelStateEnum.Blank
+                        Case ViewModeEnum.Blank
                             ' As with the class, Nothing and "" are equal under VB string
                             ' comparison, so both hide the field in Blank mode.
                             If (TuitionApplicant_PupilSchoolYear = "") Then
@@ -281,7 +281,7 @@ Partial Public Class DiaryViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.ViewModelStateEnum.Blank
+                        Case ViewModeEnum.Blank
                             ' A Date? counts as blank only when Nothing. There is no
                             ' minimum-date check here.
                             If (TuitionApplicant_PupilDOB Is Nothing) Then
@@ -332,7 +332,7 @@ Partial Public Class DiaryViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.ViewModelStateEnum.Blank
+                        Case ViewModeEnum.Blank
                             ' As with Gender, only Nothing counts as blank for this Guid?.
                             If (TuitionApplicant_VATCode Is Nothing) Then
                                 Return False
@@ -382,7 +382,7 @@ Partial Public Class DiaryViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.ViewModelStateEnum.Blank
+                        Case ViewModeEnum.Blank
                             ' A missing lookup and an empty description both compare equal to
                             ' "" and hide the field in Blank mode.
                             If (TuitionApplicant_RemissionDsc = "") Then
@@ -436,7 +436,7 @@ Partial Public Class DiaryViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.ViewModelStateEnum.Blank
+                        Case ViewModeEnum.Blank
                             ' Any non-empty code counts as present, including a single space,
                             ' because only "" and Nothing compare equal to "".
                             If (TuitionApplicant_RemissionType = "") Then
@@ -507,7 +507,7 @@ Partial Public Class DiaryViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.ViewModelStateEnum.Blank
+                        Case ViewModeEnum.Blank
                             ' When RemissionValue is Nothing, the comparison yields Nothing,
                             ' which If treats as False. A missing value therefore stays
                             ' visible in Blank mode, and only a stored 0 hides it.
@@ -559,7 +559,7 @@ Partial Public Class DiaryViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.ViewModelStateEnum.Blank
+                        Case ViewModeEnum.Blank
                             ' A missing lookup and an empty description both compare equal to
                             ' "" and hide the field in Blank mode.
                             If (TuitionApplicant_SubsidyDsc = "") Then
@@ -610,7 +610,7 @@ Partial Public Class DiaryViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.ViewModelStateEnum.Blank
+                        Case ViewModeEnum.Blank
                             ' As with RemissionType, any non-empty one-character code,
                             ' including a space, counts as present.
                             If (TuitionApplicant_SubsidyType = "") Then
@@ -676,7 +676,7 @@ Partial Public Class DiaryViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.ViewModelStateEnum.Blank
+                        Case ViewModeEnum.Blank
                             ' A Nothing SubsidyValue makes this comparison Nothing, which If
                             ' treats as False. The field stays visible, and only a stored 0
                             ' hides it in Blank mode.
@@ -728,7 +728,7 @@ Partial Public Class DiaryViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.ViewModelStateEnum.Blank
+                        Case ViewModeEnum.Blank
                             ' Nothing and "" compare equal here, so a missing plan hides the
                             ' field in Blank mode.
                             If (TuitionApplicant_ActivityPlanDsc = "") Then
@@ -779,7 +779,7 @@ Partial Public Class DiaryViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.ViewModelStateEnum.Blank
+                        Case ViewModeEnum.Blank
                             ' A missing lookup hides the name in Blank mode, because Nothing
                             ' equals "" under VB string comparison.
                             If (TuitionApplicant_FirstName = "") Then
@@ -830,7 +830,7 @@ Partial Public Class DiaryViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.ViewModelStateEnum.Blank
+                        Case ViewModeEnum.Blank
                             ' A missing lookup hides the name in Blank mode, because Nothing
                             ' equals "" under VB string comparison.
                             If (TuitionApplicant_LastName = "") Then
@@ -888,7 +888,7 @@ Partial Public Class DiaryViewModel
                     Select Case ViewMode
                         ' Unlike the text fields, this flag is not checked for blank. Blank
                         ' mode and every other mode both show it.
-                        Case Core.ViewModelStateEnum.Blank
+                        Case ViewModeEnum.Blank
                             Return True
                         Case Else
                             Return True
@@ -933,7 +933,7 @@ Partial Public Class DiaryViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.ViewModelStateEnum.Blank
+                        Case ViewModeEnum.Blank
                             ' Nothing and "" compare equal, so a missing lookup hides the
                             ' contact name in Blank mode.
                             If (TuitionApplicant_VenueContactName = "") Then
@@ -992,7 +992,7 @@ Partial Public Class DiaryViewModel
                     Select Case ViewMode
                         ' A missing category already reads as 0, so there is no blank state to
                         ' test. The field is shown in every mode unless user code hides it.
-                        Case Core.ViewModelStateEnum.Blank
+                        Case ViewModeEnum.Blank
                             Return True
                         Case Else
                             Return True

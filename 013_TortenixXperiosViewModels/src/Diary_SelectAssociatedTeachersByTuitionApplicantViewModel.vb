@@ -74,7 +74,7 @@ Public Class Diary_SelectAssociatedTeachersByTuitionApplicantViewModelCollection
     ''' </summary>
     ''' <param name="Owner">The owner of the items to be retrieved </param>
     ''' <returns>List of type Tortenix.Xperios.Models.Diary_SelectAssociatedTeachersByTuitionApplicantModel </returns>
-    Public Async Function GetItemsAsync(ByVal Owner As System.Guid) As Task(Of Tortenix.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.Diary_SelectAssociatedTeachersByTuitionApplicantModel))
+    Public Async Function GetItemsAsync(ByVal Owner As System.Guid) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.Diary_SelectAssociatedTeachersByTuitionApplicantModel))
 
         Dim DiaryProxy As New DataProxy.DiaryProxy(UseMaster, False)
         Dim ServerReply As ServerModelListReplyContext(Of Diary_SelectAssociatedTeachersByTuitionApplicantModel) = Await DiaryProxy.SelectAssociatedTeachersByTuitionApplicantAsync(Owner)

@@ -63,9 +63,9 @@ Public Class Diary_SelectInForceActivityPlansByVenueTeacherViewModelCollection
     ''' Returns the server reply so the caller can check Success; the list is already reloaded when
     ''' the reply comes back.
     ''' </summary>
-    Public Async Function GetItemsAsync(ByVal TeacherID As Guid, ByVal VenueID As Guid, ByVal AsAt As Date) As Task(Of Tortenix.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.Diary_SelectInForceActivityPlansByVenueTeacherModel))
+    Public Async Function GetItemsAsync(ByVal TeacherID As Guid, ByVal VenueID As Guid, ByVal AsAt As Date) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.Diary_SelectInForceActivityPlansByVenueTeacherModel))
 
-        Dim ServerReply As Tortenix.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.Diary_SelectInForceActivityPlansByVenueTeacherModel)
+        Dim ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.Diary_SelectInForceActivityPlansByVenueTeacherModel)
 
         ServerReply = Await New Tortenix.Xperios.DataProxy.DiaryProxy(Me.UseMaster, False).SelectInForceActivityPlansByVenueTeacherAsync(TeacherID, VenueID, AsAt)
 
@@ -75,7 +75,7 @@ Public Class Diary_SelectInForceActivityPlansByVenueTeacherViewModelCollection
 
     End Function
 
-    Private Async Function LoadListAsync(ByVal ServerReply As Tortenix.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.Diary_SelectInForceActivityPlansByVenueTeacherModel)) As Task
+    Private Async Function LoadListAsync(ByVal ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.Diary_SelectInForceActivityPlansByVenueTeacherModel)) As Task
 
         Dim _ServerModel As Tortenix.Xperios.Models.Diary_SelectInForceActivityPlansByVenueTeacherModel
 
@@ -88,7 +88,7 @@ Public Class Diary_SelectInForceActivityPlansByVenueTeacherViewModelCollection
             For Each _ServerModel In ServerReply.ModelList
 
                 Dim _ViewModel As Tortenix.Xperios.ViewModels.Diary_SelectInForceActivityPlansByVenueTeacherViewModel
-                Dim _ServerReply As Tortenix.Core.ServerReplyContext
+                Dim _ServerReply As Tortenix.Xperios.Core.ServerReplyContext
 
                 _ViewModel = New Tortenix.Xperios.ViewModels.Diary_SelectInForceActivityPlansByVenueTeacherViewModel(Me, True)
                 _ViewModel.ItemModel = _ServerModel

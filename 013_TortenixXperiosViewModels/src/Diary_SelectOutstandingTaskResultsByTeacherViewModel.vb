@@ -35,7 +35,7 @@ Public Class Diary_SelectOutstandingTaskResultsByTeacherViewModelCollection
 		Return New Diary_SelectOutstandingTaskResultsByTeacherViewModel(Me, True) With {.ItemModel = Diary_SelectOutstandingTaskResultsByTeacherModel}
 	End Function
 
-	Public Async Function GetItemsAsync(ContactID As Guid) As Task(Of Tortenix.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.Diary_SelectOutstandingTaskResultsByTeacherModel))
+	Public Async Function GetItemsAsync(ContactID As Guid) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.Diary_SelectOutstandingTaskResultsByTeacherModel))
 		Dim proxy As New Tortenix.Xperios.DataProxy.DiaryProxy(UseMaster, False)
 		Dim ServerReply = Await proxy.SelectOutstandingTaskResultsByTeacherAsync(ContactID)
 
@@ -46,7 +46,7 @@ Public Class Diary_SelectOutstandingTaskResultsByTeacherViewModelCollection
 	End Function
 
 
-	Private Async Function LoadListAsync(ServerReply As Tortenix.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.Diary_SelectOutstandingTaskResultsByTeacherModel)) As Task
+	Private Async Function LoadListAsync(ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.Diary_SelectOutstandingTaskResultsByTeacherModel)) As Task
 		If ServerReply.Success = True Then
 			' The list is cleared only when the server reports success, so a failed call leaves
 			' the previously loaded items in place.

@@ -47,13 +47,13 @@ Public Class Diary_SelectTermStartDatesViewModelCollection
     Return NewDiary_SelectTermStartDatesViewModel
   End Function
 
-  Public Async Function GetItemsAsync(DiaryID As Guid) As Task(Of Tortenix.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.Diary_SelectTermStartDatesModel))
-    Dim ServerReply As Tortenix.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.Diary_SelectTermStartDatesModel) = Await New Tortenix.Xperios.DataProxy.DiaryProxy(Me.UseMaster, False).SelectTermStartDatesAsync(DiaryID)
+  Public Async Function GetItemsAsync(DiaryID As Guid) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.Diary_SelectTermStartDatesModel))
+    Dim ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.Diary_SelectTermStartDatesModel) = Await New Tortenix.Xperios.DataProxy.DiaryProxy(Me.UseMaster, False).SelectTermStartDatesAsync(DiaryID)
     Await Me.LoadListAsync(ServerReply)
     Return ServerReply
   End Function
 
-  Private Async Function LoadListAsync(ServerReply As Tortenix.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.Diary_SelectTermStartDatesModel)) As Task
+  Private Async Function LoadListAsync(ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.Diary_SelectTermStartDatesModel)) As Task
     ' On a failed reply the existing items stay untouched. Only a successful reply clears and
     ' rebuilds the list.
     If ServerReply.Success Then

@@ -19,7 +19,7 @@ Partial Public Class DiscountCodeViewModel
           isVisible = True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
           ' Outside View mode the row shows whether or not the value is empty.
-          If ViewMode = Bootstrapper.DisplayViewModes.View Then
+          If ViewMode = ViewModeEnum.View Then
             ' VB's = on strings treats Nothing as equal to "", so this hides the row both when
             ' the audience text is empty and when it is Nothing.
             If EventID_Audience = "" Then
@@ -72,7 +72,7 @@ Partial Public Class DiscountCodeViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           isVisible = True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          If ViewMode = Bootstrapper.DisplayViewModes.View Then
+          If ViewMode = ViewModeEnum.View Then
             ' Nullable Guid fields count as empty only when HasValue is False. Any stored Guid
             ' keeps the row visible in View mode.
             If Not EventID_ActivitySection.HasValue Then
@@ -117,7 +117,7 @@ Partial Public Class DiscountCodeViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           isVisible = True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          If ViewMode = Bootstrapper.DisplayViewModes.View Then
+          If ViewMode = ViewModeEnum.View Then
             If Not EventID_ActivityLevel.HasValue Then
               isVisible = False
             Else
@@ -162,7 +162,7 @@ Partial Public Class DiscountCodeViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           isVisible = True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          If ViewMode = Bootstrapper.DisplayViewModes.View Then
+          If ViewMode = ViewModeEnum.View Then
             ' With no linked event, EventID_EventCode is Nothing through the ?. operator. VB's
             ' string = treats Nothing as "", so the row is hidden in View mode instead of
             ' throwing.
@@ -208,7 +208,7 @@ Partial Public Class DiscountCodeViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           isVisible = True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          If ViewMode = Bootstrapper.DisplayViewModes.View Then
+          If ViewMode = ViewModeEnum.View Then
             If EventID_MinimumRequirements = "" Then
               isVisible = False
             Else
@@ -251,7 +251,7 @@ Partial Public Class DiscountCodeViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           isVisible = True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          If ViewMode = Bootstrapper.DisplayViewModes.View Then
+          If ViewMode = ViewModeEnum.View Then
             If EventID_Instructions = "" Then
               isVisible = False
             Else
@@ -429,7 +429,7 @@ Partial Public Class DiscountCodeViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           isVisible = True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          If ViewMode = Bootstrapper.DisplayViewModes.View Then
+          If ViewMode = ViewModeEnum.View Then
             ' Zero covers both a stored cost of 0 and a missing event, since EventID_Cost falls
             ' back to 0D. In View mode a free event therefore shows no cost row.
             If EventID_Cost = 0 Then
@@ -486,7 +486,7 @@ Partial Public Class DiscountCodeViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           isVisible = True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          If ViewMode = Bootstrapper.DisplayViewModes.View Then
+          If ViewMode = ViewModeEnum.View Then
             ' A deposit of 0 hides the row in View mode. A missing event also reads as 0D, so
             ' the two cases cannot be told apart here.
             If EventID_Deposit = 0 Then
@@ -541,7 +541,7 @@ Partial Public Class DiscountCodeViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           isVisible = True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          If ViewMode = Bootstrapper.DisplayViewModes.View Then
+          If ViewMode = ViewModeEnum.View Then
             If EventID_LeadDelegateCost = 0 Then
               isVisible = False
             Else
@@ -584,7 +584,7 @@ Partial Public Class DiscountCodeViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           isVisible = True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          If ViewMode = Bootstrapper.DisplayViewModes.View Then
+          If ViewMode = ViewModeEnum.View Then
             If Not EventID_AdditionalInformationForm.HasValue Then
               isVisible = False
             Else
@@ -627,7 +627,7 @@ Partial Public Class DiscountCodeViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           isVisible = True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          If ViewMode = Bootstrapper.DisplayViewModes.View Then
+          If ViewMode = ViewModeEnum.View Then
             ' A capacity of 0, whether stored or from a missing event, hides the row in View
             ' mode.
             If EventID_Capacity = 0 Then
@@ -672,7 +672,7 @@ Partial Public Class DiscountCodeViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           isVisible = True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          If ViewMode = Bootstrapper.DisplayViewModes.View Then
+          If ViewMode = ViewModeEnum.View Then
             ' A threshold of 0, stored or from a missing event, hides the row in View mode, the
             ' same rule as Capacity.
             If EventID_Threshold = 0 Then
@@ -903,7 +903,7 @@ Partial Public Class DiscountCodeViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           isVisible = True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          If ViewMode = Bootstrapper.DisplayViewModes.View Then
+          If ViewMode = ViewModeEnum.View Then
             ' Nothing and "" both count as empty here, so in View mode the status row only shows
             ' once the event carries a status letter.
             If EventID_EventStatus = "" Then

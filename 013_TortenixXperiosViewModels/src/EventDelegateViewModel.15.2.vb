@@ -35,7 +35,7 @@ Partial Public Class EventDelegateViewModel
             ' A user-defined label overrides the language string. The second argument is the
             ' English fallback used when no translation exists.
             If (UserGetLabelDsc("DiscountCodeID_Archive", lbl)) Then Return lbl
-            Return [Shared].ViewModels.XperiosLanguage.GetLanguageString("Archive", "Archive")
+            Return XperiosLanguage.GetLanguageString("Archive", "Archive")
         End Get
     End Property
     Public ReadOnly Property DiscountCodeID_Archive_Visible As Boolean
@@ -104,7 +104,7 @@ Partial Public Class EventDelegateViewModel
             ' Same label precedence: user label first, then language key "TransNo" with its
             ' English fallback.
             If (UserGetLabelDsc("InvoiceTransID_TransNo", lbl)) Then Return lbl
-            Return [Shared].ViewModels.XperiosLanguage.GetLanguageString("TransNo", "Trans No")
+            Return XperiosLanguage.GetLanguageString("TransNo", "Trans No")
         End Get
     End Property
     Public ReadOnly Property InvoiceTransID_TransNo_Visible As Boolean
@@ -139,7 +139,7 @@ Partial Public Class EventDelegateViewModel
         Get
             Dim lbl As String = ""
             If (UserGetLabelDsc("InvoiceTransID_TransDate", lbl)) Then Return lbl
-            Return [Shared].ViewModels.XperiosLanguage.GetLanguageString("TransDate", "Trans Date")
+            Return XperiosLanguage.GetLanguageString("TransDate", "Trans Date")
         End Get
     End Property
     Public ReadOnly Property InvoiceTransID_TransDate_Visible As Boolean
@@ -166,7 +166,7 @@ Partial Public Class EventDelegateViewModel
         Get
             Dim lbl As String = ""
             If (UserGetLabelDsc("InvoiceTransID_Debtor", lbl)) Then Return lbl
-            Return [Shared].ViewModels.XperiosLanguage.GetLanguageString("Debtor", "Debtor")
+            Return XperiosLanguage.GetLanguageString("Debtor", "Debtor")
         End Get
     End Property
     Public ReadOnly Property InvoiceTransID_Debtor_Visible As Boolean
@@ -201,7 +201,7 @@ Partial Public Class EventDelegateViewModel
         Get
             Dim lbl As String = ""
             If (UserGetLabelDsc("InvoiceTransID_TransValue", lbl)) Then Return lbl
-            Return [Shared].ViewModels.XperiosLanguage.GetLanguageString("TransValue", "Trans Value")
+            Return XperiosLanguage.GetLanguageString("TransValue", "Trans Value")
         End Get
     End Property
     Public ReadOnly Property InvoiceTransID_TransValue_Visible As Boolean
@@ -234,7 +234,7 @@ Partial Public Class EventDelegateViewModel
         Get
             Dim lbl As String = ""
             If (UserGetLabelDsc("InvoiceTransID_PaidValue", lbl)) Then Return lbl
-            Return [Shared].ViewModels.XperiosLanguage.GetLanguageString("PaidValue", "Paid Value")
+            Return XperiosLanguage.GetLanguageString("PaidValue", "Paid Value")
         End Get
     End Property
     Public ReadOnly Property InvoiceTransID_PaidValue_Visible As Boolean
@@ -279,7 +279,7 @@ Partial Public Class EventDelegateViewModel
         Get
             Dim lbl As String = ""
             If (UserGetLabelDsc("InvoiceTransID_Status", lbl)) Then Return lbl
-            Return [Shared].ViewModels.XperiosLanguage.GetLanguageString("Status", "Status")
+            Return XperiosLanguage.GetLanguageString("Status", "Status")
         End Get
     End Property
     Public ReadOnly Property InvoiceTransID_Status_Visible As Boolean

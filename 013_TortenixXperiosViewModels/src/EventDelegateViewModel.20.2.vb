@@ -1,8 +1,8 @@
 Imports Tortenix.Core
 Imports Tortenix.Core.ViewModels
 Imports Tortenix.Xperios.Shared.ViewModels
-Imports Ccve = Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum
-Imports Vme = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum
+Imports Ccve = Tortenix.Xperios.Core.TortenixCoreEnums.CheckVisibilityEnum
+Imports Vme = Tortenix.Xperios.Core.TortenixCoreEnums.ViewModeEnum
 
 Partial Public Class EventDelegateViewModel
 

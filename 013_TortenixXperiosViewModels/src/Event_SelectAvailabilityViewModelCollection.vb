@@ -53,10 +53,10 @@ Public Class Event_SelectAvailabilityViewModelCollection
   End Function
 
 
-  Public Async Function GetItemsAsync(ByVal EventID As Guid) As Task(Of Tortenix.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.Event_SelectAvailabilityModel))
+  Public Async Function GetItemsAsync(ByVal EventID As Guid) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.Event_SelectAvailabilityModel))
 
 
-    Dim ServerReply As Tortenix.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.Event_SelectAvailabilityModel) = Await New Tortenix.Xperios.DataProxy.EventProxy(Me.UseMaster, False).SelectAvailabilityAsync(EventID)
+    Dim ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.Event_SelectAvailabilityModel) = Await New Tortenix.Xperios.DataProxy.EventProxy(Me.UseMaster, False).SelectAvailabilityAsync(EventID)
 
     Await Me.LoadListAsync(ServerReply)
 
@@ -65,7 +65,7 @@ Public Class Event_SelectAvailabilityViewModelCollection
   End Function
 
 
-  Private Async Function LoadListAsync(ByVal ServerReply As Tortenix.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.Event_SelectAvailabilityModel)) As Task
+  Private Async Function LoadListAsync(ByVal ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.Event_SelectAvailabilityModel)) As Task
     If ServerReply.Success Then
 
       ' The list is cleared only on success, so a failed reply leaves the previous items in place.

@@ -17,7 +17,7 @@ Public Class ExamBoardViewModel
     <VSEditor("tblExamBoard", "ExamBoard")>
     Public Property ExamBoard As Guid
         Get
-            If Utils.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
             ElseIf ItemModel IsNot Nothing Then
                 ' The loaded item takes precedence. The lookup row is used only when no full
@@ -82,7 +82,7 @@ Public Class ExamBoardViewModel
     <VSEditor("tblExamBoard", "ExamBoardName", maxLength:=50)>
     Public Property ExamBoardName As String
         Get
-            If Utils.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "(ExamBoardName Value)"
             ElseIf ItemModel IsNot Nothing Then
                 Return ItemModel.ExamBoardName
@@ -144,7 +144,7 @@ Public Class ExamBoardViewModel
 
     Public ReadOnly Property AbbrvDsc As String
         Get
-            If Utils.Bootstrapper.IsDesignMode Then Return "AB"
+            If Bootstrapper.IsDesignMode Then Return "AB"
             ' The user-defined abbreviation comes first, then the lookup row's, and only
             ' without a lookup row one derived from DisplayName.
             Dim UseAbbrvDsc As String = GetAbbrv()

@@ -93,7 +93,7 @@ Partial Public Class ExamRecordViewModel
                     ' In Create mode a field with no linked value is hidden, so a blank new form
                     ' does not show empty read-only rows. In every other view mode the field is
                     ' shown even when empty.
-                    If (Me.ViewMode() = DataProxy.ContentModeEnum.Create) Then
+                    If (Me.ViewMode() = ViewModeEnum.Create) Then
                         ' Because Nothing = "" is True for VB strings, the field is hidden both
                         ' when there is no linked record and when the code is empty.
                         If (Me.GroupMemberID_Status = "") Then
@@ -477,7 +477,7 @@ Partial Public Class ExamRecordViewModel
                 Case Core.TortenixCoreEnums.CheckVisibilityEnum.Show
                     retval = True
                 Case Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If (Me.ViewMode() = DataProxy.ContentModeEnum.Create) Then
+                    If (Me.ViewMode() = ViewModeEnum.Create) Then
                         ' In Create mode the date is hidden until the linked record has a start
                         ' date. Outside Create it is always shown.
                         If Not Me.GroupMemberID_StartDate.HasValue Then
@@ -559,7 +559,7 @@ Partial Public Class ExamRecordViewModel
                 Case Core.TortenixCoreEnums.CheckVisibilityEnum.Show
                     retval = True
                 Case Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If (Me.ViewMode() = DataProxy.ContentModeEnum.Create) Then
+                    If (Me.ViewMode() = ViewModeEnum.Create) Then
                         ' In Create mode the date is hidden while the linked finish date has no
                         ' value.
                         If Not Me.GroupMemberID_FinishDate.HasValue Then
@@ -625,7 +625,7 @@ Partial Public Class ExamRecordViewModel
                 Case Core.TortenixCoreEnums.CheckVisibilityEnum.Show
                     retval = True
                 Case Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If (Me.ViewMode() = DataProxy.ContentModeEnum.Create) Then
+                    If (Me.ViewMode() = ViewModeEnum.Create) Then
                         ' Only a missing value hides the field in Create mode. Any present key
                         ' counts as set.
                         If Not Me.GroupMemberID_Subject.HasValue Then
@@ -688,7 +688,7 @@ Partial Public Class ExamRecordViewModel
                 Case Core.TortenixCoreEnums.CheckVisibilityEnum.Show
                     retval = True
                 Case Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If (Me.ViewMode() = DataProxy.ContentModeEnum.Create) Then
+                    If (Me.ViewMode() = ViewModeEnum.Create) Then
                         ' Nothing and "" both hide the field in Create mode, because VB string
                         ' equality treats them as equal.
                         If (Me.GroupMemberID_Part = "") Then
@@ -750,7 +750,7 @@ Partial Public Class ExamRecordViewModel
                 Case Core.TortenixCoreEnums.CheckVisibilityEnum.Show
                     retval = True
                 Case Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If (Me.ViewMode() = DataProxy.ContentModeEnum.Create) Then
+                    If (Me.ViewMode() = ViewModeEnum.Create) Then
                         ' In Create mode an empty or missing member number hides the field.
                         If (Me.GroupMemberID_MemberNo = "") Then
                             retval = False
@@ -811,7 +811,7 @@ Partial Public Class ExamRecordViewModel
                 Case Core.TortenixCoreEnums.CheckVisibilityEnum.Show
                     retval = True
                 Case Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If (Me.ViewMode() = DataProxy.ContentModeEnum.Create) Then
+                    If (Me.ViewMode() = ViewModeEnum.Create) Then
                         ' In Create mode the notes are hidden while empty or missing.
                         ' Whitespace-only text counts as present and stays visible.
                         If (Me.GroupMemberID_Notes = "") Then
@@ -873,7 +873,7 @@ Partial Public Class ExamRecordViewModel
                 Case Core.TortenixCoreEnums.CheckVisibilityEnum.Show
                     retval = True
                 Case Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If (Me.ViewMode() = DataProxy.ContentModeEnum.Create) Then
+                    If (Me.ViewMode() = ViewModeEnum.Create) Then
                         ' In Create mode the booker is hidden until the linked record has one.
                         If Not Me.GroupMemberID_Booker.HasValue Then
                             retval = False
@@ -954,7 +954,7 @@ Partial Public Class ExamRecordViewModel
                 Case Core.TortenixCoreEnums.CheckVisibilityEnum.Show
                     retval = True
                 Case Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If (Me.ViewMode() = DataProxy.ContentModeEnum.Create) Then
+                    If (Me.ViewMode() = ViewModeEnum.Create) Then
                         ' In Create mode the notification date is hidden while it has no value.
                         If Not Me.GroupMemberID_LeaveRequestNotificationDate.HasValue Then
                             retval = False
@@ -1032,7 +1032,7 @@ Partial Public Class ExamRecordViewModel
                 Case Core.TortenixCoreEnums.CheckVisibilityEnum.Show
                     retval = True
                 Case Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If (Me.ViewMode() = DataProxy.ContentModeEnum.Create) Then
+                    If (Me.ViewMode() = ViewModeEnum.Create) Then
                         ' In Create mode the leave request date is hidden while it has no value.
                         If Not Me.GroupMemberID_LeaveRequestDate.HasValue Then
                             retval = False
@@ -1093,7 +1093,7 @@ Partial Public Class ExamRecordViewModel
                 Case Core.TortenixCoreEnums.CheckVisibilityEnum.Show
                     retval = True
                 Case Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If (Me.ViewMode() = DataProxy.ContentModeEnum.Create) Then
+                    If (Me.ViewMode() = ViewModeEnum.Create) Then
                         ' Nothing and "" both hide the field in Create mode.
                         If (Me.GroupMemberID_LeaveRequestInfo = "") Then
                             retval = False

@@ -119,7 +119,7 @@ Partial Public Class ExamSessionApplicantViewModel
         Get
             ' In design mode a fixed placeholder is returned before the lookup is read, so no
             ' invoice lookup is needed there.
-            If TortenixCore.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             End If
             ' The lookup property is read on every get and nothing is cached here. Each access
@@ -176,7 +176,7 @@ End Property
     <VSEditor("tblDLInvoice", "CreatedBy")>  _
     Public ReadOnly Property InvoiceTransID_CreatedBy As Guid
         Get
-            If TortenixCore.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             End If
             Dim nonDefaultLookup as LKDLInvoiceViewModel
@@ -234,7 +234,7 @@ End Property
     <VSEditor("tblDLInvoice", "Tags", MaxLength:=4000)>  _
     Public ReadOnly Property InvoiceTransID_Tags As String
         Get
-            If TortenixCore.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "(Tags Value)"
             End If
             Dim nonDefaultLookup as LKDLInvoiceViewModel
@@ -285,7 +285,7 @@ End Property
     <VSEditor("tblDLInvoice", "ExportedDate")>  _
     Public ReadOnly Property InvoiceTransID_ExportedDate As Nullable(Of Date)
         Get
-            If TortenixCore.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 ' CType converts this text with VB's culture-aware string-to-date rules. It
                 ' runs only in design mode.
                 Return CType("01-Jan-2000",Date)
@@ -361,7 +361,7 @@ End Property
         Get
             ' The placeholder text is not empty, so in design mode the View-mode emptiness
             ' check always shows this field.
-            If TortenixCore.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "(ExamBoardCentreDsc Value)"
             End If
             Dim nonDefaultLookup as LKExamBoardCentreViewModel
@@ -411,7 +411,7 @@ End Property
     <VSEditor("tblExamBoardCentre", "ExamBoard")>  _
     Public ReadOnly Property ExamCentre_ExamBoard As Guid
         Get
-            If TortenixCore.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             End If
             Dim nonDefaultLookup as LKExamBoardCentreViewModel
@@ -498,7 +498,7 @@ End Property
     <VSEditor("tblExamSession", "ExamSessionDsc", MaxLength:=100)>  _
     Public ReadOnly Property ExamSession_ExamSessionDsc As String
         Get
-            If TortenixCore.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "(ExamSessionDsc Value)"
             End If
             Dim nonDefaultLookup as LKExamSessionViewModel
@@ -548,7 +548,7 @@ End Property
     <VSEditor("tblExamSession", "ExamSessionCode", MaxLength:=30)>  _
     Public ReadOnly Property ExamSession_ExamSessionCode As String
         Get
-            If TortenixCore.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "(ExamSessionCode Value)"
             End If
             Dim nonDefaultLookup as LKExamSessionViewModel
@@ -598,7 +598,7 @@ End Property
     <VSEditor("tblExamSession", "ServiceType")>  _
     Public ReadOnly Property ExamSession_ServiceType As Guid
         Get
-            If TortenixCore.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             End If
             Dim nonDefaultLookup as LKExamSessionViewModel
@@ -648,7 +648,7 @@ End Property
     <VSEditor("tblExamSession", "StartDate")>  _
     Public ReadOnly Property ExamSession_StartDate As DateTime
         Get
-            If TortenixCore.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 ' The design-mode placeholder date is not Date.MinValue, so in design mode the
                 ' View-mode check shows the field.
                 Return CType("01-Jan-2000",Date)
@@ -718,7 +718,7 @@ End Property
     <VSEditor("tblExamSession", "EndDate")>  _
     Public ReadOnly Property ExamSession_EndDate As DateTime
         Get
-            If TortenixCore.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return CType("01-Jan-2000",Date)
             End If
             Dim nonDefaultLookup as LKExamSessionViewModel
@@ -781,7 +781,7 @@ End Property
     <VSEditor("tblExamSession", "AcademicYear")>  _
     Public ReadOnly Property ExamSession_AcademicYear As Guid
         Get
-            If TortenixCore.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             End If
             Dim nonDefaultLookup as LKExamSessionViewModel
@@ -835,7 +835,7 @@ End Property
     <VSEditor("tblExamSession", "FullDsc", MaxLength:=10000)>  _
     Public ReadOnly Property ExamSession_FullDsc As String
         Get
-            If TortenixCore.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "(FullDsc Value)"
             End If
             Dim nonDefaultLookup as LKExamSessionViewModel
@@ -887,7 +887,7 @@ End Property
     <VSEditor("tblExamSession", "Audience", MaxLength:=10000)>  _
     Public ReadOnly Property ExamSession_Audience As String
         Get
-            If TortenixCore.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "(Audience Value)"
             End If
             Dim nonDefaultLookup as LKExamSessionViewModel
@@ -937,7 +937,7 @@ End Property
     <VSEditor("tblExamSession", "ActivitySection")>  _
     Public ReadOnly Property ExamSession_ActivitySection As Nullable(Of Guid)
         Get
-            If TortenixCore.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 ' The design-mode value has HasValue True, so the View-mode check below shows
                 ' the field in design mode.
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
@@ -989,7 +989,7 @@ End Property
     <VSEditor("tblExamSession", "ActivityLevel")>  _
     Public ReadOnly Property ExamSession_ActivityLevel As Nullable(Of Guid)
         Get
-            If TortenixCore.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             End If
             Dim nonDefaultLookup as LKExamSessionViewModel
@@ -1039,7 +1039,7 @@ End Property
     <VSEditor("tblExamSession", "MinimumRequirements", MaxLength:=10000)>  _
     Public ReadOnly Property ExamSession_MinimumRequirements As String
         Get
-            If TortenixCore.Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "(MinimumRequirements Value)"
             End If
             Dim nonDefaultLookup as LKExamSessionViewModel

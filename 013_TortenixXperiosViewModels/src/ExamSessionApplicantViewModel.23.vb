@@ -60,7 +60,7 @@ Partial Public Class ExamSessionApplicantViewModel
             If UserGetLabelDsc("PupilID_Contact2IncludeInCorrespondence", LabelDsc) Then
                 Return LabelDsc
             End If
-            Return [Shared].ViewModels.XperiosLanguage.GetLanguageString(Code:="Contact2IncludeInCorrespondence",
+            Return XperiosLanguage.GetLanguageString(Code:="Contact2IncludeInCorrespondence",
                                                              strDefaultValue:="Contact 2Include In Correspondence")
         End Get
     End Property
@@ -102,7 +102,7 @@ Partial Public Class ExamSessionApplicantViewModel
             If UserGetLabelDsc("PupilID_MatureStudent", LabelDsc) Then
                 Return LabelDsc
             End If
-            Return [Shared].ViewModels.XperiosLanguage.GetLanguageString(Code:="MatureStudent",
+            Return XperiosLanguage.GetLanguageString(Code:="MatureStudent",
                                                              strDefaultValue:="Mature Student")
         End Get
     End Property
@@ -148,7 +148,7 @@ Partial Public Class ExamSessionApplicantViewModel
             If UserGetLabelDsc("PupilID_Pronouns", LabelDsc) Then
                 Return LabelDsc
             End If
-            Return [Shared].ViewModels.XperiosLanguage.GetLanguageString(Code:="Pronouns",
+            Return XperiosLanguage.GetLanguageString(Code:="Pronouns",
                                                              strDefaultValue:="Pronouns")
         End Get
     End Property
@@ -200,7 +200,7 @@ Partial Public Class ExamSessionApplicantViewModel
             If UserGetLabelDsc("PupilID_GenderSelfIdentify", LabelDsc) Then
                 Return LabelDsc
             End If
-            Return [Shared].ViewModels.XperiosLanguage.GetLanguageString(Code:="GenderSelfIdentify",
+            Return XperiosLanguage.GetLanguageString(Code:="GenderSelfIdentify",
                                                              strDefaultValue:="Gender Self Identify")
         End Get
     End Property
@@ -250,7 +250,7 @@ Partial Public Class ExamSessionApplicantViewModel
             If UserGetLabelDsc("PupilID_EthnicitySelfIdentify", LabelDsc) Then
                 Return LabelDsc
             End If
-            Return [Shared].ViewModels.XperiosLanguage.GetLanguageString(Code:="EthnicitySelfIdentify",
+            Return XperiosLanguage.GetLanguageString(Code:="EthnicitySelfIdentify",
                                                              strDefaultValue:="Ethnicity Self Identify")
         End Get
     End Property
@@ -301,7 +301,7 @@ Partial Public Class ExamSessionApplicantViewModel
             If UserGetLabelDsc("PupilID_FSM", LabelDsc) Then
                 Return LabelDsc
             End If
-            Return [Shared].ViewModels.XperiosLanguage.GetLanguageString(Code:="FSM",
+            Return XperiosLanguage.GetLanguageString(Code:="FSM",
                                                              strDefaultValue:="FSM")
         End Get
     End Property
@@ -343,7 +343,7 @@ Partial Public Class ExamSessionApplicantViewModel
             If UserGetLabelDsc("PupilID_PupilPremium", LabelDsc) Then
                 Return LabelDsc
             End If
-            Return [Shared].ViewModels.XperiosLanguage.GetLanguageString(Code:="PupilPremium",
+            Return XperiosLanguage.GetLanguageString(Code:="PupilPremium",
                                                              strDefaultValue:="Pupil Premium")
         End Get
     End Property
@@ -405,7 +405,7 @@ Partial Public Class ExamSessionApplicantViewModel
             If UserGetLabelDsc("PupilID_ConsentDate1", LabelDsc) Then
                 Return LabelDsc
             End If
-            Return [Shared].ViewModels.XperiosLanguage.GetLanguageString(Code:="ConsentDate1",
+            Return XperiosLanguage.GetLanguageString(Code:="ConsentDate1",
                                                              strDefaultValue:="Consent Date 1")
         End Get
     End Property
@@ -469,7 +469,7 @@ Partial Public Class ExamSessionApplicantViewModel
             If UserGetLabelDsc("PupilID_ConsentDate2", LabelDsc) Then
                 Return LabelDsc
             End If
-            Return [Shared].ViewModels.XperiosLanguage.GetLanguageString(Code:="ConsentDate2",
+            Return XperiosLanguage.GetLanguageString(Code:="ConsentDate2",
                                                              strDefaultValue:="Consent Date 2")
         End Get
     End Property
@@ -531,7 +531,7 @@ Partial Public Class ExamSessionApplicantViewModel
             If UserGetLabelDsc("PupilID_ConsentDate3", LabelDsc) Then
                 Return LabelDsc
             End If
-            Return [Shared].ViewModels.XperiosLanguage.GetLanguageString(Code:="ConsentDate3",
+            Return XperiosLanguage.GetLanguageString(Code:="ConsentDate3",
                                                              strDefaultValue:="Consent Date 3")
         End Get
     End Property
@@ -593,7 +593,7 @@ Partial Public Class ExamSessionApplicantViewModel
             If UserGetLabelDsc("PupilID_ConsentDate4", LabelDsc) Then
                 Return LabelDsc
             End If
-            Return [Shared].ViewModels.XperiosLanguage.GetLanguageString(Code:="ConsentDate4",
+            Return XperiosLanguage.GetLanguageString(Code:="ConsentDate4",
                                                              strDefaultValue:="Consent Date 4")
         End Get
     End Property
@@ -655,7 +655,7 @@ Partial Public Class ExamSessionApplicantViewModel
             If UserGetLabelDsc("PupilID_ConsentDate5", LabelDsc) Then
                 Return LabelDsc
             End If
-            Return [Shared].ViewModels.XperiosLanguage.GetLanguageString(Code:="ConsentDate5",
+            Return XperiosLanguage.GetLanguageString(Code:="ConsentDate5",
                                                              strDefaultValue:="Consent Date 5")
         End Get
     End Property
@@ -717,7 +717,7 @@ Partial Public Class ExamSessionApplicantViewModel
             If UserGetLabelDsc("PupilID_ConsentDate6", LabelDsc) Then
                 Return LabelDsc
             End If
-            Return [Shared].ViewModels.XperiosLanguage.GetLanguageString(Code:="ConsentDate6",
+            Return XperiosLanguage.GetLanguageString(Code:="ConsentDate6",
                                                              strDefaultValue:="Consent Date 6")
         End Get
     End Property
@@ -766,7 +766,7 @@ Partial Public Class ExamSessionApplicantViewModel
             If UserGetLabelDsc("PupilID_ConsentGiven1", LabelDsc) Then
                 Return LabelDsc
             End If
-            Return [Shared].ViewModels.XperiosLanguage.GetLanguageString(Code:="ConsentGiven1",
+            Return XperiosLanguage.GetLanguageString(Code:="ConsentGiven1",
                                                              strDefaultValue:="Consent Given 1")
         End Get
     End Property
@@ -809,7 +809,7 @@ Partial Public Class ExamSessionApplicantViewModel
             If UserGetLabelDsc("PupilID_ConsentGiven2", LabelDsc) Then
                 Return LabelDsc
             End If
-            Return [Shared].ViewModels.XperiosLanguage.GetLanguageString(Code:="ConsentGiven2",
+            Return XperiosLanguage.GetLanguageString(Code:="ConsentGiven2",
                                                              strDefaultValue:="Consent Given 2")
         End Get
     End Property
@@ -851,7 +851,7 @@ Partial Public Class ExamSessionApplicantViewModel
             If UserGetLabelDsc("PupilID_ConsentGiven3", LabelDsc) Then
                 Return LabelDsc
             End If
-            Return [Shared].ViewModels.XperiosLanguage.GetLanguageString(Code:="ConsentGiven3",
+            Return XperiosLanguage.GetLanguageString(Code:="ConsentGiven3",
                                                              strDefaultValue:="Consent Given 3")
         End Get
     End Property
@@ -893,7 +893,7 @@ Partial Public Class ExamSessionApplicantViewModel
             If UserGetLabelDsc("PupilID_ConsentGiven4", LabelDsc) Then
                 Return LabelDsc
             End If
-            Return [Shared].ViewModels.XperiosLanguage.GetLanguageString(Code:="ConsentGiven4",
+            Return XperiosLanguage.GetLanguageString(Code:="ConsentGiven4",
                                                              strDefaultValue:="Consent Given 4")
         End Get
     End Property

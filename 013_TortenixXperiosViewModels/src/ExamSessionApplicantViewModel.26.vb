@@ -51,20 +51,6 @@ Partial Public Class ExamSessionApplicantViewModel
         Return LServerReplyContext
     End Function
 
-    ''' <summary>
-    ''' A changed consent collection re-raises the visibility property so bound views
-    ''' re-evaluate it.
-    ''' </summary>
-    Private Sub PupilViewModelPropertyChanged(sender As Object, e As PropertyChangedEventArgs)
-        Select Case e.PropertyName
-            ' Control the visibility of the Consent Header and READs. 
-            Case "ContactConsentViewModelCollection"
-
-                ' Need to hide the header and READs
-                RaisePropertyChanged("PupilConsentDetails_Visible")
-        End Select
-    End Sub
-
 #Region "ServiceType_ServiceTypeModel"
 
     Public Overloads Property ServiceType_ServiceTypeLK As LKServiceTypeViewModel

@@ -325,7 +325,7 @@ Public Property Archive As Boolean
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     'User code check
-                    If Me.ViewMode = BaseViewModel.ViewModeEnum.Summary Then
+                    If Me.ViewMode = ViewModeEnum.Summary Then
                         Return True
                     Else
                         Return True
@@ -396,7 +396,7 @@ Public Property ExportDefinition As String
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     'User code check
-                    If Me.ViewMode = BaseViewModel.ViewModeEnum.Summary Then
+                    If Me.ViewMode = ViewModeEnum.Summary Then
                         ' VB's string = treats Nothing as equal to "", so a missing definition
                         ' and an empty one both hide the field in the summary view.
                         If Me.ExportDefinition = "" Then
@@ -469,7 +469,7 @@ Public Property ExportDsc As String
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     'User code check
-                    If Me.ViewMode = BaseViewModel.ViewModeEnum.Summary Then
+                    If Me.ViewMode = ViewModeEnum.Summary Then
                         ' Nothing and "" compare equal here, so a missing or empty name both
                         ' hide the field in the summary view.
                         If Me.ExportDsc = "" Then
@@ -542,7 +542,7 @@ Public Property ExportFileName As String
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     'User code check
-                    If Me.ViewMode = BaseViewModel.ViewModeEnum.Summary Then
+                    If Me.ViewMode = ViewModeEnum.Summary Then
                         ' Nothing and "" compare equal here, so a missing or empty file name
                         ' both hide the field in the summary view.
                         If Me.ExportFileName = "" Then
@@ -616,7 +616,7 @@ Public Property ExportID As Guid
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     'User code check
-                    If Me.ViewMode = BaseViewModel.ViewModeEnum.Summary Then
+                    If Me.ViewMode = ViewModeEnum.Summary Then
                         Return True
                     Else
                         Return True
@@ -712,7 +712,7 @@ Public Property ExportType As Integer?
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     'User code check
-                    If Me.ViewMode = BaseViewModel.ViewModeEnum.Summary Then
+                    If Me.ViewMode = ViewModeEnum.Summary Then
                         ' If ExportType is Nothing, the comparison yields Nothing, which If
                         ' treats as False, so the field stays visible in the summary; only an
                         ' explicit 0 hides it.
@@ -827,7 +827,7 @@ Public Property QueryID As Guid
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     'User code check
-                    If Me.ViewMode = BaseViewModel.ViewModeEnum.Summary Then
+                    If Me.ViewMode = ViewModeEnum.Summary Then
                         Return True
                     Else
                         Return True
@@ -891,7 +891,7 @@ Public Property QueryID As Guid
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     'User code check
-                    If Me.ViewMode = BaseViewModel.ViewModeEnum.Summary Then
+                    If Me.ViewMode = ViewModeEnum.Summary Then
                         ' A missing lookup entry gives Nothing, which compares equal to "", so
                         ' the summary hides the field.
                         If Me.QueryID_QueryDsc = "" Then
@@ -933,7 +933,7 @@ Public Property QueryID As Guid
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     'User code check
-                    If Me.ViewMode = BaseViewModel.ViewModeEnum.Summary Then
+                    If Me.ViewMode = ViewModeEnum.Summary Then
                         ' Hidden in the summary when the full description is missing or empty.
                         If Me.QueryID_QueryFullDsc = "" Then
                             Return False
@@ -975,7 +975,7 @@ Public Property QueryID As Guid
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     'User code check
-                    If Me.ViewMode = BaseViewModel.ViewModeEnum.Summary Then
+                    If Me.ViewMode = ViewModeEnum.Summary Then
                         Return True
                     Else
                         Return True
@@ -1033,7 +1033,7 @@ Public Property QueryID As Guid
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     'User code check
-                    If Me.ViewMode = BaseViewModel.ViewModeEnum.Summary Then
+                    If Me.ViewMode = ViewModeEnum.Summary Then
                         ' The summary hides the field when the type equals NotSet.
                         If Me.QueryID_QueryType = QueryModel.QueryTypeEnum.NotSet Then
                             Return False
@@ -1109,7 +1109,7 @@ Public Property QueryID As Guid
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     'User code check
-                    If Me.ViewMode = BaseViewModel.ViewModeEnum.Summary Then
+                    If Me.ViewMode = ViewModeEnum.Summary Then
                         ' Hidden in the summary when the tags are missing or empty.
                         If Me.QueryID_Tags = "" Then
                             Return False
@@ -1150,7 +1150,7 @@ Public Property QueryID As Guid
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     'User code check
-                    If Me.ViewMode = BaseViewModel.ViewModeEnum.Summary Then
+                    If Me.ViewMode = ViewModeEnum.Summary Then
                         ' Hidden in the summary when no author is recorded.
                         If Me.QueryID_Author = "" Then
                             Return False
@@ -1191,7 +1191,7 @@ Public Property QueryID As Guid
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     'User code check
-                    If Me.ViewMode = BaseViewModel.ViewModeEnum.Summary Then
+                    If Me.ViewMode = ViewModeEnum.Summary Then
                         ' Hidden in the summary when there is no SQL text.
                         If Me.QueryID_QuerySQL = "" Then
                             Return False
@@ -1277,7 +1277,7 @@ Public Property QueryID As Guid
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     'User code check
-                    If Me.ViewMode = BaseViewModel.ViewModeEnum.Summary Then
+                    If Me.ViewMode = ViewModeEnum.Summary Then
                         ' The summary hides the section when it equals System, so
                         ' System-section queries show no section there.
                         If Me.QueryID_QuerySection = QueryModel.QuerySectionENum.System Then
@@ -1476,7 +1476,7 @@ Public Property QueryID As Guid
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     'User code check
-                    If Me.ViewMode = BaseViewModel.ViewModeEnum.Summary Then
+                    If Me.ViewMode = ViewModeEnum.Summary Then
                         ' Hidden in the summary when the sub-section is missing or empty.
                         If Me.QueryID_QuerySubSection = "" Then
                             Return False
@@ -1513,7 +1513,7 @@ Public Property QueryID As Guid
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     'User code check
-                    If Me.ViewMode = BaseViewModel.ViewModeEnum.Summary Then
+                    If Me.ViewMode = ViewModeEnum.Summary Then
                         Return True
                     Else
                         Return True

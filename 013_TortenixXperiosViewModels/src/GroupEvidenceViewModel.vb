@@ -111,7 +111,7 @@ Partial Public Class GroupEvidenceViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = BaseViewModel.ViewModeEnum.ReadOnly Then
+                    If ViewMode = ViewModeEnum.ReadOnly Then
                         'Hide any empty fields if read only.
                         If DateEvidenceProvided = Nothing Then Return False
                     End If
@@ -179,7 +179,7 @@ Partial Public Class GroupEvidenceViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = BaseViewModel.ViewModeEnum.ReadOnly Then
+                    If ViewMode = ViewModeEnum.ReadOnly Then
                         'Hide any empty fields if read only.
                         If FileExtension = "" Then Return False
                     End If
@@ -243,7 +243,7 @@ Partial Public Class GroupEvidenceViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' Key fields have no empty check. Read-only mode never hides them on its
                     ' own; only user code can.
-                    If ViewMode = BaseViewModel.ViewModeEnum.ReadOnly Then
+                    If ViewMode = ViewModeEnum.ReadOnly Then
                     End If
                     Return True
             End Select
@@ -304,7 +304,7 @@ Partial Public Class GroupEvidenceViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = BaseViewModel.ViewModeEnum.ReadOnly Then
+                    If ViewMode = ViewModeEnum.ReadOnly Then
                         'Hide any empty fields if read only.
                         If GroupEvidenceDsc = "" Then Return False
                     End If
@@ -368,7 +368,7 @@ Partial Public Class GroupEvidenceViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = BaseViewModel.ViewModeEnum.ReadOnly Then
+                    If ViewMode = ViewModeEnum.ReadOnly Then
                     End If
                     Return True
             End Select
@@ -426,7 +426,7 @@ Partial Public Class GroupEvidenceViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = BaseViewModel.ViewModeEnum.ReadOnly Then
+                    If ViewMode = ViewModeEnum.ReadOnly Then
                         'Hide any empty fields if read only.
                         If LinkURL = "" Then Return False
                     End If
@@ -486,7 +486,7 @@ Partial Public Class GroupEvidenceViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = BaseViewModel.ViewModeEnum.ReadOnly Then
+                    If ViewMode = ViewModeEnum.ReadOnly Then
                         'Hide any empty fields if read only.
                         If MediaType = "" Then Return False
                     End If
@@ -593,7 +593,7 @@ Partial Public Class GroupEvidenceViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = BaseViewModel.ViewModeEnum.ReadOnly Then
+                    If ViewMode = ViewModeEnum.ReadOnly Then
                     End If
                     Return True
             End Select
@@ -629,7 +629,7 @@ Partial Public Class GroupEvidenceViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = BaseViewModel.ViewModeEnum.ReadOnly Then
+                    If ViewMode = ViewModeEnum.ReadOnly Then
                         'Hide any empty fields if read only.
                         If Not GroupMemberID_PupilID.HasValue Then Return False
                     End If
@@ -705,7 +705,7 @@ Partial Public Class GroupEvidenceViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = BaseViewModel.ViewModeEnum.ReadOnly Then
+                    If ViewMode = ViewModeEnum.ReadOnly Then
                         'Hide any empty fields if read only.
                         If GroupMemberID_Status = "" Then Return False
                     End If

@@ -42,9 +42,9 @@ Partial Public Class GroupMemberViewModel
        Get
 
 
-           ' The user setting from kVisible decides first. Hide and Show are absolute, and any
+           ' The user setting from UserCodeCheckVisibility decides first. Hide and Show are absolute, and any
            ' value other than the three named ones hides the field.
-           Select Case kVisible("Debtor_AccountNo")
+           Select Case UserCodeCheckVisibility("Debtor_AccountNo")
                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                    Return False
                Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -132,7 +132,7 @@ Partial Public Class GroupMemberViewModel
        Get
 
 
-           Select Case kVisible("Debtor_DebtorStatus")
+           Select Case UserCodeCheckVisibility("Debtor_DebtorStatus")
                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                    Return False
                Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -157,7 +157,7 @@ Partial Public Class GroupMemberViewModel
 
 
    ''' <summary>
-   ''' Each status option (Closed, Held, Normal) has its own kVisible key, separate from the
+   ''' Each status option (Closed, Held, Normal) has its own UserCodeCheckVisibility key, separate from the
    ''' field's key. With no user setting the option is always shown, regardless of view mode or the
    ''' current status.
    ''' </summary>
@@ -165,7 +165,7 @@ Partial Public Class GroupMemberViewModel
        Get
 
 
-           Select Case kVisible("Debtor_DebtorStatus_Closed")
+           Select Case UserCodeCheckVisibility("Debtor_DebtorStatus_Closed")
                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                    Return False
                Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -185,7 +185,7 @@ Partial Public Class GroupMemberViewModel
        Get
 
 
-           Select Case kVisible("Debtor_DebtorStatus_Held")
+           Select Case UserCodeCheckVisibility("Debtor_DebtorStatus_Held")
                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                    Return False
                Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -205,7 +205,7 @@ Partial Public Class GroupMemberViewModel
        Get
 
 
-           Select Case kVisible("Debtor_DebtorStatus_Normal")
+           Select Case UserCodeCheckVisibility("Debtor_DebtorStatus_Normal")
                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                    Return False
                Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -266,7 +266,7 @@ Partial Public Class GroupMemberViewModel
        Get
 
 
-           Select Case kVisible("Debtor_DebtAllowanceDate")
+           Select Case UserCodeCheckVisibility("Debtor_DebtAllowanceDate")
                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                    Return False
                Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -314,7 +314,7 @@ Partial Public Class GroupMemberViewModel
        Get
 
 
-           Select Case kVisible("Debtor_DebtAllowanceNotes")
+           Select Case UserCodeCheckVisibility("Debtor_DebtAllowanceNotes")
                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                    Return False
                Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -391,7 +391,7 @@ Partial Public Class GroupMemberViewModel
        Get
 
 
-           Select Case kVisible("Debtor_InstallmentOption")
+           Select Case UserCodeCheckVisibility("Debtor_InstallmentOption")
                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                    Return False
                Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -413,14 +413,14 @@ Partial Public Class GroupMemberViewModel
 
 
    ''' <summary>
-   ''' This option has its own kVisible key, like the status options. It is shown unless the user
+   ''' This option has its own UserCodeCheckVisibility key, like the status options. It is shown unless the user
    ''' setting says Hide or holds an unrecognised value, whatever the view mode or current option.
    ''' </summary>
    Public ReadOnly Property Debtor_InstallmentOption_OnApplicationOrOffer_Visible() As Boolean
        Get
 
 
-           Select Case kVisible("Debtor_InstallmentOption_OnApplicationOrOffer")
+           Select Case UserCodeCheckVisibility("Debtor_InstallmentOption_OnApplicationOrOffer")
                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                    Return False
                Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -440,7 +440,7 @@ Partial Public Class GroupMemberViewModel
        Get
 
 
-           Select Case kVisible("Debtor_InstallmentOption_OnInvoice")
+           Select Case UserCodeCheckVisibility("Debtor_InstallmentOption_OnInvoice")
                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                    Return False
                Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -480,7 +480,7 @@ Partial Public Class GroupMemberViewModel
        Get
 
 
-           Select Case kVisible("Debtor_DDSortCode")
+           Select Case UserCodeCheckVisibility("Debtor_DDSortCode")
                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                    Return False
                Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -527,7 +527,7 @@ Partial Public Class GroupMemberViewModel
        Get
 
 
-           Select Case kVisible("Debtor_DDAccountNo")
+           Select Case UserCodeCheckVisibility("Debtor_DDAccountNo")
                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                    Return False
                Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -572,7 +572,7 @@ Partial Public Class GroupMemberViewModel
        Get
 
 
-           Select Case kVisible("Debtor_DDAccountName")
+           Select Case UserCodeCheckVisibility("Debtor_DDAccountName")
                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                    Return False
                Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -637,7 +637,7 @@ Partial Public Class GroupMemberViewModel
        Get
 
 
-           Select Case kVisible("Debtor_DDAmount")
+           Select Case UserCodeCheckVisibility("Debtor_DDAmount")
                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                    Return False
                Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -686,7 +686,7 @@ Partial Public Class GroupMemberViewModel
        Get
 
 
-           Select Case kVisible("Debtor_DDRef")
+           Select Case UserCodeCheckVisibility("Debtor_DDRef")
                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                    Return False
                Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -746,7 +746,7 @@ Partial Public Class GroupMemberViewModel
        Get
 
 
-           Select Case kVisible("Debtor_DDStartDate")
+           Select Case UserCodeCheckVisibility("Debtor_DDStartDate")
                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                    Return False
                Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -806,7 +806,7 @@ Partial Public Class GroupMemberViewModel
        Get
 
 
-           Select Case kVisible("Debtor_DDNextPaymentDate")
+           Select Case UserCodeCheckVisibility("Debtor_DDNextPaymentDate")
                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                    Return False
                Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -868,7 +868,7 @@ Partial Public Class GroupMemberViewModel
        Get
 
 
-           Select Case kVisible("Debtor_DDSubmittedAmount")
+           Select Case UserCodeCheckVisibility("Debtor_DDSubmittedAmount")
                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                    Return False
                Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -929,7 +929,7 @@ Partial Public Class GroupMemberViewModel
        Get
 
 
-           Select Case kVisible("Debtor_DDSubmittedDate")
+           Select Case UserCodeCheckVisibility("Debtor_DDSubmittedDate")
                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                    Return False
                Case TortenixCoreEnums.CheckVisibilityEnum.Show

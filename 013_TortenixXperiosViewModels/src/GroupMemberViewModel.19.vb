@@ -66,7 +66,7 @@ Partial Public Class GroupMemberViewModel
                 ' The language lookup uses the bare column name as key and the English text as
                 ' fallback. It drops the "Term2InvoiceLineID_" prefix that the user override key
                 ' carries.
-                sRet = XperiosCore.Core.XperiosLanguage.GetLanguageString("RemissionAmt", "Remission Amt")
+                sRet = XperiosLanguage.GetLanguageString("RemissionAmt", "Remission Amt")
             End If
             Return sRet
         End Get
@@ -104,7 +104,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim sRet As String = ""
             If Me.UserGetLabelDsc("Term2InvoiceLineID_DiscountCodeID", sRet) = False Then
-                sRet = XperiosCore.Core.XperiosLanguage.GetLanguageString("DiscountCodeID", "Discount Code ID")
+                sRet = XperiosLanguage.GetLanguageString("DiscountCodeID", "Discount Code ID")
             End If
             Return sRet
         End Get
@@ -146,7 +146,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim sRet As String = ""
             If Me.UserGetLabelDsc("Term2InvoiceLineID_DiscountCodeAmt", sRet) = False Then
-                sRet = XperiosCore.Core.XperiosLanguage.GetLanguageString("DiscountCodeAmt", "Discount Code Amt")
+                sRet = XperiosLanguage.GetLanguageString("DiscountCodeAmt", "Discount Code Amt")
             End If
             Return sRet
         End Get
@@ -183,7 +183,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim sRet As String = ""
             If Me.UserGetLabelDsc("Term2InvoiceLineID_DiscountDsc", sRet) = False Then
-                sRet = XperiosCore.Core.XperiosLanguage.GetLanguageString("DiscountDsc", "Discount")
+                sRet = XperiosLanguage.GetLanguageString("DiscountDsc", "Discount")
             End If
             Return sRet
         End Get
@@ -226,7 +226,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim sRet As String = ""
             If Me.UserGetLabelDsc("Term2InvoiceLineID_SiblingDiscount", sRet) = False Then
-                sRet = XperiosCore.Core.XperiosLanguage.GetLanguageString("SiblingDiscount", "Sibling Discount")
+                sRet = XperiosLanguage.GetLanguageString("SiblingDiscount", "Sibling Discount")
             End If
             Return sRet
         End Get
@@ -266,7 +266,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim sRet As String = ""
             If Me.UserGetLabelDsc("Term2InvoiceLineID_MultiDiscount", sRet) = False Then
-                sRet = XperiosCore.Core.XperiosLanguage.GetLanguageString("MultiDiscount", "Multi Discount")
+                sRet = XperiosLanguage.GetLanguageString("MultiDiscount", "Multi Discount")
             End If
             Return sRet
         End Get
@@ -310,7 +310,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim sRet As String = ""
             If Me.UserGetLabelDsc("Term2InvoiceLineID_Discount", sRet) = False Then
-                sRet = XperiosCore.Core.XperiosLanguage.GetLanguageString("Discount", "Discount")
+                sRet = XperiosLanguage.GetLanguageString("Discount", "Discount")
             End If
             Return sRet
         End Get
@@ -350,7 +350,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim sRet As String = ""
             If Me.UserGetLabelDsc("Term2InvoiceLineID_DeliveryCharge", sRet) = False Then
-                sRet = XperiosCore.Core.XperiosLanguage.GetLanguageString("DeliveryCharge", "Delivery Charge")
+                sRet = XperiosLanguage.GetLanguageString("DeliveryCharge", "Delivery Charge")
             End If
             Return sRet
         End Get
@@ -390,7 +390,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim sRet As String = ""
             If Me.UserGetLabelDsc("Term2InvoiceLineID_GoodsValue", sRet) = False Then
-                sRet = XperiosCore.Core.XperiosLanguage.GetLanguageString("GoodsValue", "Goods Value")
+                sRet = XperiosLanguage.GetLanguageString("GoodsValue", "Goods Value")
             End If
             Return sRet
         End Get
@@ -433,7 +433,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim sRet As String = ""
             If Me.UserGetLabelDsc("Term2InvoiceLineID_VATValue", sRet) = False Then
-                sRet = XperiosCore.Core.XperiosLanguage.GetLanguageString("VATValue", "VATValue")
+                sRet = XperiosLanguage.GetLanguageString("VATValue", "VATValue")
             End If
             Return sRet
         End Get
@@ -470,7 +470,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim sRet As String = ""
             If Me.UserGetLabelDsc("Term2InvoiceLineID_Narrative", sRet) = False Then
-                sRet = XperiosCore.Core.XperiosLanguage.GetLanguageString("Narrative", "Narrative")
+                sRet = XperiosLanguage.GetLanguageString("Narrative", "Narrative")
             End If
             Return sRet
         End Get
@@ -503,7 +503,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim sRet As String = ""
             If Me.UserGetLabelDsc("Term2InvoiceLineID_LedgerCode", sRet) = False Then
-                sRet = XperiosCore.Core.XperiosLanguage.GetLanguageString("LedgerCode", "Ledger Code")
+                sRet = XperiosLanguage.GetLanguageString("LedgerCode", "Ledger Code")
             End If
             Return sRet
         End Get
@@ -537,7 +537,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim sRet As String = ""
             If Me.UserGetLabelDsc("Term2InvoiceLineID_ServiceType", sRet) = False Then
-                sRet = XperiosCore.Core.XperiosLanguage.GetLanguageString("ServiceType", "Service Type")
+                sRet = XperiosLanguage.GetLanguageString("ServiceType", "Service Type")
             End If
             Return sRet
         End Get
@@ -608,7 +608,7 @@ Partial Public Class GroupMemberViewModel
         Get
             Dim sRet As String = ""
             If Me.UserGetLabelDsc("Term2InvoiceLineID_SourceType", sRet) = False Then
-                sRet = XperiosCore.Core.XperiosLanguage.GetLanguageString("SourceType", "Source Type")
+                sRet = XperiosLanguage.GetLanguageString("SourceType", "Source Type")
             End If
             Return sRet
         End Get

@@ -51,7 +51,7 @@ Partial Public Class GroupMemberViewModel
 		Get
 			Dim ReturnValue As String = ""
 			Dim PopulatedByUserCode As Boolean = UserGetLabelDsc("PupilID_ContactShareInfoQuestionDate", ReturnValue)
-			If PopulatedByUserCode = False Then ReturnValue = [Shared].ViewModels.XperiosLanguage.GetLanguageString("ContactShareInfoQuestionDate", "Contact Share Info Question Date")
+			If PopulatedByUserCode = False Then ReturnValue = XperiosLanguage.GetLanguageString("ContactShareInfoQuestionDate", "Contact Share Info Question Date")
 			Return ReturnValue
 		End Get
 	End Property
@@ -85,7 +85,7 @@ Partial Public Class GroupMemberViewModel
 		Get
 			Dim ReturnValue As String = ""
 			Dim PopulatedByUserCode As Boolean = UserGetLabelDsc("PupilID_Contact1ShareInfoAllowed", ReturnValue)
-			If PopulatedByUserCode = False Then ReturnValue = [Shared].ViewModels.XperiosLanguage.GetLanguageString("Contact1ShareInfoAllowed", "Contact 1Share Info Allowed")
+			If PopulatedByUserCode = False Then ReturnValue = XperiosLanguage.GetLanguageString("Contact1ShareInfoAllowed", "Contact 1Share Info Allowed")
 			Return ReturnValue
 		End Get
 	End Property
@@ -121,7 +121,7 @@ Partial Public Class GroupMemberViewModel
 		Get
 			Dim ReturnValue As String = ""
 			Dim PopulatedByUserCode As Boolean = UserGetLabelDsc("PupilID_Contact2ShareInfoAllowed", ReturnValue)
-			If PopulatedByUserCode = False Then ReturnValue = [Shared].ViewModels.XperiosLanguage.GetLanguageString("Contact2ShareInfoAllowed", "Contact 2Share Info Allowed")
+			If PopulatedByUserCode = False Then ReturnValue = XperiosLanguage.GetLanguageString("Contact2ShareInfoAllowed", "Contact 2Share Info Allowed")
 			Return ReturnValue
 		End Get
 	End Property
@@ -157,7 +157,7 @@ Partial Public Class GroupMemberViewModel
 		Get
 			Dim ReturnValue As String = ""
 			Dim PopulatedByUserCode As Boolean = UserGetLabelDsc("PupilID_NationalityCode", ReturnValue)
-			If PopulatedByUserCode = False Then ReturnValue = [Shared].ViewModels.XperiosLanguage.GetLanguageString("NationalityCode", "Nationality Code")
+			If PopulatedByUserCode = False Then ReturnValue = XperiosLanguage.GetLanguageString("NationalityCode", "Nationality Code")
 			Return ReturnValue
 		End Get
 	End Property
@@ -191,7 +191,7 @@ Partial Public Class GroupMemberViewModel
 		Get
 			Dim ReturnValue As String = ""
 			Dim PopulatedByUserCode As Boolean = UserGetLabelDsc("PupilID_EthnicGroup", ReturnValue)
-			If PopulatedByUserCode = False Then ReturnValue = [Shared].ViewModels.XperiosLanguage.GetLanguageString("EthnicGroup", "Ethnic Group")
+			If PopulatedByUserCode = False Then ReturnValue = XperiosLanguage.GetLanguageString("EthnicGroup", "Ethnic Group")
 			Return ReturnValue
 		End Get
 	End Property
@@ -240,7 +240,7 @@ Partial Public Class GroupMemberViewModel
 		Get
 			Dim ReturnValue As String = ""
 			Dim PopulatedByUserCode As Boolean = UserGetLabelDsc("PupilID_DOB", ReturnValue)
-			If PopulatedByUserCode = False Then ReturnValue = [Shared].ViewModels.XperiosLanguage.GetLanguageString("DOB", "DOB")
+			If PopulatedByUserCode = False Then ReturnValue = XperiosLanguage.GetLanguageString("DOB", "DOB")
 			Return ReturnValue
 		End Get
 	End Property
@@ -274,7 +274,7 @@ Partial Public Class GroupMemberViewModel
 		Get
 			Dim ReturnValue As String = ""
 			Dim PopulatedByUserCode As Boolean = UserGetLabelDsc("PupilID_Gender", ReturnValue)
-			If PopulatedByUserCode = False Then ReturnValue = [Shared].ViewModels.XperiosLanguage.GetLanguageString("Gender", "Gender")
+			If PopulatedByUserCode = False Then ReturnValue = XperiosLanguage.GetLanguageString("Gender", "Gender")
 			Return ReturnValue
 		End Get
 	End Property
@@ -308,7 +308,7 @@ Partial Public Class GroupMemberViewModel
 		Get
 			Dim ReturnValue As String = ""
 			Dim PopulatedByUserCode As Boolean = UserGetLabelDsc("PupilID_FirstName", ReturnValue)
-			If PopulatedByUserCode = False Then ReturnValue = [Shared].ViewModels.XperiosLanguage.GetLanguageString("FirstName", "First Name")
+			If PopulatedByUserCode = False Then ReturnValue = XperiosLanguage.GetLanguageString("FirstName", "First Name")
 			Return ReturnValue
 		End Get
 	End Property
@@ -342,7 +342,7 @@ Partial Public Class GroupMemberViewModel
 		Get
 			Dim ReturnValue As String = ""
 			Dim PopulatedByUserCode As Boolean = UserGetLabelDsc("PupilID_AddressLine1", ReturnValue)
-			If PopulatedByUserCode = False Then ReturnValue = [Shared].ViewModels.XperiosLanguage.GetLanguageString("AddressLine1", "Address Line 1")
+			If PopulatedByUserCode = False Then ReturnValue = XperiosLanguage.GetLanguageString("AddressLine1", "Address Line 1")
 			Return ReturnValue
 		End Get
 	End Property
@@ -376,7 +376,7 @@ Partial Public Class GroupMemberViewModel
 		Get
 			Dim ReturnValue As String = ""
 			Dim PopulatedByUserCode As Boolean = UserGetLabelDsc("PupilID_AddressLine2", ReturnValue)
-			If PopulatedByUserCode = False Then ReturnValue = [Shared].ViewModels.XperiosLanguage.GetLanguageString("AddressLine2", "Address Line 2")
+			If PopulatedByUserCode = False Then ReturnValue = XperiosLanguage.GetLanguageString("AddressLine2", "Address Line 2")
 			Return ReturnValue
 		End Get
 	End Property
@@ -410,7 +410,7 @@ Partial Public Class GroupMemberViewModel
 		Get
 			Dim ReturnValue As String = ""
 			Dim PopulatedByUserCode As Boolean = UserGetLabelDsc("PupilID_Town", ReturnValue)
-			If PopulatedByUserCode = False Then ReturnValue = [Shared].ViewModels.XperiosLanguage.GetLanguageString("Town", "Town")
+			If PopulatedByUserCode = False Then ReturnValue = XperiosLanguage.GetLanguageString("Town", "Town")
 			Return ReturnValue
 		End Get
 	End Property
@@ -444,7 +444,7 @@ Partial Public Class GroupMemberViewModel
 		Get
 			Dim ReturnValue As String = ""
 			Dim PopulatedByUserCode As Boolean = UserGetLabelDsc("PupilID_County", ReturnValue)
-			If PopulatedByUserCode = False Then ReturnValue = [Shared].ViewModels.XperiosLanguage.GetLanguageString("County", "County")
+			If PopulatedByUserCode = False Then ReturnValue = XperiosLanguage.GetLanguageString("County", "County")
 			Return ReturnValue
 		End Get
 	End Property
@@ -478,7 +478,7 @@ Partial Public Class GroupMemberViewModel
 		Get
 			Dim ReturnValue As String = ""
 			Dim PopulatedByUserCode As Boolean = UserGetLabelDsc("PupilID_PostCode", ReturnValue)
-			If PopulatedByUserCode = False Then ReturnValue = [Shared].ViewModels.XperiosLanguage.GetLanguageString("PostCode", "Post Code")
+			If PopulatedByUserCode = False Then ReturnValue = XperiosLanguage.GetLanguageString("PostCode", "Post Code")
 			Return ReturnValue
 		End Get
 	End Property
@@ -512,7 +512,7 @@ Partial Public Class GroupMemberViewModel
 		Get
 			Dim ReturnValue As String = ""
 			Dim PopulatedByUserCode As Boolean = UserGetLabelDsc("PupilID_CountryCode", ReturnValue)
-			If PopulatedByUserCode = False Then ReturnValue = [Shared].ViewModels.XperiosLanguage.GetLanguageString("CountryCode", "Country Code")
+			If PopulatedByUserCode = False Then ReturnValue = XperiosLanguage.GetLanguageString("CountryCode", "Country Code")
 			Return ReturnValue
 		End Get
 	End Property
@@ -546,7 +546,7 @@ Partial Public Class GroupMemberViewModel
 		Get
 			Dim ReturnValue As String = ""
 			Dim PopulatedByUserCode As Boolean = UserGetLabelDsc("PupilID_Email", ReturnValue)
-			If PopulatedByUserCode = False Then ReturnValue = [Shared].ViewModels.XperiosLanguage.GetLanguageString("Email", "Email")
+			If PopulatedByUserCode = False Then ReturnValue = XperiosLanguage.GetLanguageString("Email", "Email")
 			Return ReturnValue
 		End Get
 	End Property
@@ -580,7 +580,7 @@ Partial Public Class GroupMemberViewModel
 		Get
 			Dim ReturnValue As String = ""
 			Dim PopulatedByUserCode As Boolean = UserGetLabelDsc("PupilID_Mobile1", ReturnValue)
-			If PopulatedByUserCode = False Then ReturnValue = [Shared].ViewModels.XperiosLanguage.GetLanguageString("Mobile1", "Mobile 1")
+			If PopulatedByUserCode = False Then ReturnValue = XperiosLanguage.GetLanguageString("Mobile1", "Mobile 1")
 			Return ReturnValue
 		End Get
 	End Property
@@ -614,7 +614,7 @@ Partial Public Class GroupMemberViewModel
 		Get
 			Dim ReturnValue As String = ""
 			Dim PopulatedByUserCode As Boolean = UserGetLabelDsc("PupilID_LandLine1", ReturnValue)
-			If PopulatedByUserCode = False Then ReturnValue = [Shared].ViewModels.XperiosLanguage.GetLanguageString("LandLine1", "Land Line 1")
+			If PopulatedByUserCode = False Then ReturnValue = XperiosLanguage.GetLanguageString("LandLine1", "Land Line 1")
 			Return ReturnValue
 		End Get
 	End Property

@@ -38,7 +38,7 @@ Partial Public Class GroupMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case XperiosEnums.ViewModeEnum.SearchView
+                        Case ViewModeEnum.SearchView
                             ' In VB a Nothing string compares equal to "", so a missing pupil and
                             ' an empty address are both hidden in search view.
                             If Me.PupilID_DoctorsAddress = "" Then
@@ -77,7 +77,7 @@ Partial Public Class GroupMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case XperiosEnums.ViewModeEnum.SearchView
+                        Case ViewModeEnum.SearchView
                             ' As with the address, this hides both Nothing and "" in search view.
                             If Me.PupilID_DoctorsTelNo = "" Then
                                 Return False
@@ -133,7 +133,7 @@ Partial Public Class GroupMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case XperiosEnums.ViewModeEnum.SearchView
+                        Case ViewModeEnum.SearchView
                             ' A nullable Date is tested with Is Nothing because "" does not apply
                             ' here. Only an absent date is hidden in search view.
                             If Me.PupilID_AssistedPurchaseDate Is Nothing Then
@@ -174,7 +174,7 @@ Partial Public Class GroupMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case XperiosEnums.ViewModeEnum.SearchView
+                        Case ViewModeEnum.SearchView
                             ' Nothing and "" both count as empty and are hidden in search view.
                             If Me.Remission_RemissionDsc = "" Then
                                 Return False
@@ -213,7 +213,7 @@ Partial Public Class GroupMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case XperiosEnums.ViewModeEnum.SearchView
+                        Case ViewModeEnum.SearchView
                             ' The visibility rule matches RemissionDsc.
                             If Me.Remission_RemissionFullDsc = "" Then
                                 Return False
@@ -274,7 +274,7 @@ Partial Public Class GroupMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case XperiosEnums.ViewModeEnum.SearchView
+                        Case ViewModeEnum.SearchView
                             ' The test is on the raw code, not the caption. An unrecognised code
                             ' is therefore visible in search view even though its formatted text
                             ' is "".
@@ -352,7 +352,7 @@ Partial Public Class GroupMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case XperiosEnums.ViewModeEnum.SearchView
+                        Case ViewModeEnum.SearchView
                             ' For a Single, = Nothing means = 0, so a zero remission value is
                             ' treated as empty and hidden in search view.
                             If Me.Remission_RemissionValue = Nothing Then
@@ -392,7 +392,7 @@ Partial Public Class GroupMemberViewModel
                     ' A Boolean has no empty state, so both view-mode branches show it. Only a
                     ' user Hide setting removes it.
                     Select Case Me.ViewMode
-                        Case XperiosEnums.ViewModeEnum.SearchView
+                        Case ViewModeEnum.SearchView
                             Return True
                         Case Else
                             Return True
@@ -424,7 +424,7 @@ Partial Public Class GroupMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' Always shown unless the user hides it, as for AvailableOnline.
                     Select Case Me.ViewMode
-                        Case XperiosEnums.ViewModeEnum.SearchView
+                        Case ViewModeEnum.SearchView
                             Return True
                         Case Else
                             Return True
@@ -456,7 +456,7 @@ Partial Public Class GroupMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' Always shown unless the user hides it, as for AvailableOnline.
                     Select Case Me.ViewMode
-                        Case XperiosEnums.ViewModeEnum.SearchView
+                        Case ViewModeEnum.SearchView
                             Return True
                         Case Else
                             Return True
@@ -488,7 +488,7 @@ Partial Public Class GroupMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case XperiosEnums.ViewModeEnum.SearchView
+                        Case ViewModeEnum.SearchView
                             ' Only an absent funding reference hides the field in search view.
                             If Me.Remission_Funding Is Nothing Then
                                 Return False
@@ -579,7 +579,7 @@ Partial Public Class GroupMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case XperiosEnums.ViewModeEnum.SearchView
+                        Case ViewModeEnum.SearchView
                             ' For an Integer, = Nothing means = 0, so a group with no category
                             ' bits is hidden in search view.
                             If Me.Remission_ServiceTypeCategoryGroup = Nothing Then
@@ -711,7 +711,7 @@ Partial Public Class GroupMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case XperiosEnums.ViewModeEnum.SearchView
+                        Case ViewModeEnum.SearchView
                             ' Only an absent service type hides the field in search view.
                             If Me.Remission_ServiceType Is Nothing Then
                                 Return False
@@ -753,7 +753,7 @@ Partial Public Class GroupMemberViewModel
                     ' School year 0 is not treated as empty. The field is shown in every view mode
                     ' unless the user hides it.
                     Select Case Me.ViewMode
-                        Case XperiosEnums.ViewModeEnum.SearchView
+                        Case ViewModeEnum.SearchView
                             Return True
                         Case Else
                             Return True

@@ -275,24 +275,4 @@ Partial Public Class GroupMemberViewModel
     End Function
 
 
-    ''' <summary>
-    ''' A change to the pupil's consent collection can change whether consent details are shown.
-    ''' </summary>
-    Private Sub PupilViewModelPropertyChanged(sender As Object, e As System.ComponentModel.PropertyChangedEventArgs)
-        Select Case e.PropertyName
-            Case "ContactConsentViewModelCollection"
-                Me.RaisePropertyChanged("PupilConsentDetails_Visible")
-        End Select
-    End Sub
-
-    Public Async Function ReInviteAsync(ServiceType_ServiceTypeLK As Models.LKServiceTypeModel, GroupDsc As String) As Task(Of ServerReplyContext)
-        Dim SRC As New ServerReplyContext With {.Success = False, .Imports = Me.ItemCode}
-
-        With DirectCast(Me.ItemModel, GroupMemberModel)
-
-
-        End With
-        Return SRC
-    End Function
-
 End Class

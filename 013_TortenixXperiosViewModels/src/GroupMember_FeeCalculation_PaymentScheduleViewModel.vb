@@ -26,7 +26,7 @@ Public Class GroupMember_FeeCalculation_PaymentScheduleViewModel
     Public Sub New(ParentCollection As GroupMember_FeeCalculation_PaymentScheduleViewModelCollection, Attach As Boolean)
 
         'When in design mode the parent list and attach code is not run
-        If Not [Shared].Bootstrapper.IsDesignMode Then
+        If Not Bootstrapper.IsDesignMode Then
             Me.ParentListCollection = ParentCollection
             Me.Attached = Attach
             If Attach Then
@@ -70,7 +70,7 @@ Public Class GroupMember_FeeCalculation_PaymentScheduleViewModel
     Public Property Amount As Decimal
         Get
             ' Design mode returns a sample value so the designer has something to show.
-            If [Shared].Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return 1D
             ElseIf ItemModel IsNot Nothing Then
                 Return ItemModel.Amount
@@ -148,7 +148,7 @@ Public Class GroupMember_FeeCalculation_PaymentScheduleViewModel
     <VSEditor("", "Debtor")>
     Public Property Debtor As Guid?
         Get
-            If [Shared].Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 ' Design mode returns a value rather than Nothing, so HasValue is true there.
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             ElseIf ItemModel IsNot Nothing Then
@@ -220,7 +220,7 @@ Public Class GroupMember_FeeCalculation_PaymentScheduleViewModel
     <VSEditor("tblPaymentSchedule", "InstallmentOption", MaxLength:=1)>
     Public Property InstallmentOption As String
         Get
-            If [Shared].Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return "(InstallmentOption Value)"
             ElseIf ItemModel IsNot Nothing Then
                 Return ItemModel.InstallmentOption
@@ -291,7 +291,7 @@ Public Class GroupMember_FeeCalculation_PaymentScheduleViewModel
     <VSEditor("tblPaymentSchedule", "PaymentSchedule")>
     Public Property PaymentSchedule As Guid
         Get
-            If [Shared].Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             ElseIf ItemModel IsNot Nothing Then
                 Return ItemModel.PaymentSchedule
@@ -364,7 +364,7 @@ Public Class GroupMember_FeeCalculation_PaymentScheduleViewModel
     <VSEditor("tblPaymentScheduleLine", "ScheduleDate")>
     Public Property ScheduleDate As Date
         Get
-            If [Shared].Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return CDate("01-Jan-2000")
             ElseIf ItemModel IsNot Nothing Then
                 Return ItemModel.ScheduleDate

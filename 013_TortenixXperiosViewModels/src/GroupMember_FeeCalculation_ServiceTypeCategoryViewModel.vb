@@ -12,7 +12,7 @@ Public Class GroupMember_FeeCalculation_ServiceTypeCategoryViewModel
     Public Sub New(ParentCollection As GroupMember_FeeCalculation_ServiceTypeCategoryViewModelCollection, Attach As Boolean)
 
         'When in design mode the parent list and attach code is not run
-        If Not [Shared].Bootstrapper.IsDesignMode Then
+        If Not Bootstrapper.IsDesignMode Then
             Me.ParentListCollection = ParentCollection
             Me.Attached = Attach
             If Attach Then
@@ -53,7 +53,7 @@ Public Class GroupMember_FeeCalculation_ServiceTypeCategoryViewModel
     <VSEditor("", "Debtor")>
     Public Property Debtor As Guid?
         Get
-            If [Shared].Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 ' Design mode returns a value rather than Nothing, so HasValue is true there.
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             ElseIf ItemModel IsNot Nothing Then
@@ -130,7 +130,7 @@ Public Class GroupMember_FeeCalculation_ServiceTypeCategoryViewModel
     <VSEditor("", "NoOfActivity")>
     Public Property NoOfActivity As Integer
         Get
-            If [Shared].Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return 1
             ElseIf ItemModel IsNot Nothing Then
                 Return ItemModel.NoOfActivity
@@ -203,7 +203,7 @@ Public Class GroupMember_FeeCalculation_ServiceTypeCategoryViewModel
     <VSEditor("", "ServiceTypeCategory")>
     Public Property ServiceTypeCategory As Byte
         Get
-            If [Shared].Bootstrapper.IsDesignMode Then
+            If Bootstrapper.IsDesignMode Then
                 Return 1
             ElseIf ItemModel IsNot Nothing Then
                 Return ItemModel.ServiceTypeCategory

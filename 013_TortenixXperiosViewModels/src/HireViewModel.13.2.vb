@@ -93,7 +93,7 @@ Partial Public Class HireViewModel
         Case Core.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
         Case Core.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
         Case Else
-          If ViewMode = Data.Core.TortenixCRUDViewEnum.Insert Then
+          If ViewMode = ViewModeEnum.Insert Then
             If TransferedFrom_SiblingDiscount = 0.00 Then Return False Else Return True
           Else
             Return True
@@ -145,7 +145,7 @@ Partial Public Class HireViewModel
         Case Core.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
         Case Core.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
         Case Else
-          If ViewMode = Data.Core.TortenixCRUDViewEnum.Insert Then
+          If ViewMode = ViewModeEnum.Insert Then
             If TransferedFrom_GoodsValue = 0.00 Then Return False Else Return True
           Else
             Return True
@@ -197,7 +197,7 @@ Partial Public Class HireViewModel
         Case Core.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
         Case Core.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
         Case Else
-          If ViewMode = Data.Core.TortenixCRUDViewEnum.Insert Then
+          If ViewMode = ViewModeEnum.Insert Then
             If TransferedFrom_VATValue = 0.00 Then Return False Else Return True
           Else
             Return True
@@ -239,7 +239,7 @@ Partial Public Class HireViewModel
         Case Core.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
         Case Core.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
         Case Else
-          If ViewMode = Data.Core.TortenixCRUDViewEnum.Insert Then
+          If ViewMode = ViewModeEnum.Insert Then
             ' VB treats a Nothing string as equal to "", so in Insert mode this hides the
             ' narrative both when there is no transferred-from hire and when its narrative is
             ' blank.
@@ -310,7 +310,7 @@ Partial Public Class HireViewModel
         Case Core.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
         Case Core.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
         Case Else
-          If ViewMode = Data.Core.TortenixCRUDViewEnum.Insert Then
+          If ViewMode = ViewModeEnum.Insert Then
             ' As with the narrative, Nothing and "" both count as empty here. A missing
             ' transferred-from hire therefore hides the status in Insert mode.
             If TransferedFrom_Status = "" Then Return False Else Return True
@@ -328,8 +328,8 @@ Partial Public Class HireViewModel
   Public ReadOnly Property TransferedFrom_Status_Active_Visible As Boolean
     Get
       Select Case UserCodeCheckVisibility("TransferedFrom_Status_Active")
-        Case Data.Core.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-        Case Data.Core.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+        Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+        Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
         Case Else : Return True
       End Select
       Return False
@@ -338,8 +338,8 @@ Partial Public Class HireViewModel
   Public ReadOnly Property TransferedFrom_Status_Cancelled_Visible As Boolean
     Get
       Select Case UserCodeCheckVisibility("TransferedFrom_Status_Cancelled")
-        Case Data.Core.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-        Case Data.Core.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+        Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+        Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
         Case Else : Return True
       End Select
       Return False
@@ -348,8 +348,8 @@ Partial Public Class HireViewModel
   Public ReadOnly Property TransferedFrom_Status_OfferDeclined_Visible As Boolean
     Get
       Select Case UserCodeCheckVisibility("TransferedFrom_Status_OfferDeclined")
-        Case Data.Core.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-        Case Data.Core.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+        Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+        Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
         Case Else : Return True
       End Select
       Return False
@@ -358,8 +358,8 @@ Partial Public Class HireViewModel
   Public ReadOnly Property TransferedFrom_Status_Evaluating_Visible As Boolean
     Get
       Select Case UserCodeCheckVisibility("TransferedFrom_Status_Evaluating")
-        Case Data.Core.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-        Case Data.Core.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+        Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+        Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
         Case Else : Return True
       End Select
       Return False
@@ -368,8 +368,8 @@ Partial Public Class HireViewModel
   Public ReadOnly Property TransferedFrom_Status_Considering_Visible As Boolean
     Get
       Select Case UserCodeCheckVisibility("TransferedFrom_Status_Considering")
-        Case Data.Core.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-        Case Data.Core.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+        Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+        Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
         Case Else : Return True
       End Select
       Return False
@@ -378,8 +378,8 @@ Partial Public Class HireViewModel
   Public ReadOnly Property TransferedFrom_Status_ModificationRequested_Visible As Boolean
     Get
       Select Case UserCodeCheckVisibility("TransferedFrom_Status_ModificationRequested")
-        Case Data.Core.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-        Case Data.Core.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+        Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+        Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
         Case Else : Return True
       End Select
       Return False
@@ -388,8 +388,8 @@ Partial Public Class HireViewModel
   Public ReadOnly Property TransferedFrom_Status_Offered_Visible As Boolean
     Get
       Select Case UserCodeCheckVisibility("TransferedFrom_Status_Offered")
-        Case Data.Core.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-        Case Data.Core.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+        Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+        Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
         Case Else : Return True
       End Select
       Return False
@@ -398,8 +398,8 @@ Partial Public Class HireViewModel
   Public ReadOnly Property TransferedFrom_Status_RequestedCancellation_Visible As Boolean
     Get
       Select Case UserCodeCheckVisibility("TransferedFrom_Status_RequestedCancellation")
-        Case Data.Core.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-        Case Data.Core.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+        Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+        Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
         Case Else : Return True
       End Select
       Return False
@@ -408,8 +408,8 @@ Partial Public Class HireViewModel
   Public ReadOnly Property TransferedFrom_Status_ValidationRequired_Visible As Boolean
     Get
       Select Case UserCodeCheckVisibility("TransferedFrom_Status_ValidationRequired")
-        Case Data.Core.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-        Case Data.Core.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+        Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+        Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
         Case Else : Return True
       End Select
       Return False
@@ -418,8 +418,8 @@ Partial Public Class HireViewModel
   Public ReadOnly Property TransferedFrom_Status_Waiting_Visible As Boolean
     Get
       Select Case UserCodeCheckVisibility("TransferedFrom_Status_Waiting")
-        Case Data.Core.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
-        Case Data.Core.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
+        Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
+        Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
         Case Else : Return True
       End Select
       Return False
@@ -459,7 +459,7 @@ Partial Public Class HireViewModel
         Case Core.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
         Case Core.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
         Case Else
-          If ViewMode = Data.Core.TortenixCRUDViewEnum.Insert Then
+          If ViewMode = ViewModeEnum.Insert Then
             ' Nothing and "" both count as empty, so in Insert mode tags are hidden whether the
             ' source hire is missing or simply has no tags.
             If TransferedFrom_Tags = "" Then Return False Else Return True

@@ -15,7 +15,7 @@ Partial Public Class HireViewModel
                     Return True
             End Select
             Select Case ViewMode
-                Case VM.Detail
+                Case ViewModeEnum.Detail
                     ' In Detail view a zero amount is hidden. In Grid and any other mode the
                     ' field shows whatever its value.
                     Return If(Term3InvoiceLineID_Bursary1Amt = 0, False, True)
@@ -73,7 +73,7 @@ Partial Public Class HireViewModel
                     Return True
             End Select
             Select Case ViewMode
-                Case VM.Detail
+                Case ViewModeEnum.Detail
                     ' A zero second bursary is hidden in Detail view, the same rule as the
                     ' first bursary.
                     Return If(Term3InvoiceLineID_Bursary2Amt = 0, False, True)
@@ -117,7 +117,7 @@ Partial Public Class HireViewModel
                     Return True
             End Select
             Select Case ViewMode
-                Case VM.Detail
+                Case ViewModeEnum.Detail
                     ' Only Nothing hides the remission in Detail view. Any non-null value
                     ' counts as set.
                     Return If(Term3InvoiceLineID_Remission Is Nothing, False, True)
@@ -168,7 +168,7 @@ Partial Public Class HireViewModel
                     Return True
             End Select
             Select Case ViewMode
-                Case VM.Detail
+                Case ViewModeEnum.Detail
                     ' A zero remission amount is hidden in Detail view even when a remission
                     ' value is set. The two fields are tested separately.
                     Return If(Term3InvoiceLineID_RemissionAmt = 0, False, True)
@@ -210,7 +210,7 @@ Partial Public Class HireViewModel
                     Return True
             End Select
             Select Case ViewMode
-                Case VM.Detail
+                Case ViewModeEnum.Detail
                     ' Only a null discount code is hidden in Detail view. Any non-null value
                     ' counts as set.
                     Return If(Term3InvoiceLineID_DiscountCodeID Is Nothing, False, True)
@@ -259,7 +259,7 @@ Partial Public Class HireViewModel
                     Return True
             End Select
             Select Case ViewMode
-                Case VM.Detail
+                Case ViewModeEnum.Detail
                     ' A zero discount code amount is hidden in Detail view even when a
                     ' discount code is set. Each field has its own test.
                     Return If(Term3InvoiceLineID_DiscountCodeAmt = 0, False, True)
@@ -305,7 +305,7 @@ Partial Public Class HireViewModel
                     Return True
             End Select
             Select Case ViewMode
-                Case VM.Detail
+                Case ViewModeEnum.Detail
                     ' VB's = treats a Nothing string as equal to "", so in Detail view the
                     ' discount text is hidden both when the lookup row is missing and when the
                     ' description is blank.
@@ -355,7 +355,7 @@ Partial Public Class HireViewModel
                     Return True
             End Select
             Select Case ViewMode
-                Case VM.Detail
+                Case ViewModeEnum.Detail
                     ' A zero sibling discount is hidden in Detail view. Grid still shows a
                     ' column value for every row.
                     Return If(Term3InvoiceLineID_SiblingDiscount = 0, False, True)
@@ -404,7 +404,7 @@ Partial Public Class HireViewModel
                     Return True
             End Select
             Select Case ViewMode
-                Case VM.Detail
+                Case ViewModeEnum.Detail
                     ' A zero multi discount is hidden in Detail view.
                     Return If(Term3InvoiceLineID_MultiDiscount = 0, False, True)
 
@@ -450,7 +450,7 @@ Partial Public Class HireViewModel
                     Return True
             End Select
             Select Case ViewMode
-                Case VM.Detail
+                Case ViewModeEnum.Detail
                     ' A zero discount is hidden in Detail view, independently of the discount
                     ' code and its amount.
                     Return If(Term3InvoiceLineID_Discount = 0, False, True)
@@ -499,7 +499,7 @@ Partial Public Class HireViewModel
                     Return True
             End Select
             Select Case ViewMode
-                Case VM.Detail
+                Case ViewModeEnum.Detail
                     ' A zero delivery charge is hidden in Detail view.
                     Return If(Term3InvoiceLineID_DeliveryCharge = 0, False, True)
 
@@ -547,7 +547,7 @@ Partial Public Class HireViewModel
                     Return True
             End Select
             Select Case ViewMode
-                Case VM.Detail
+                Case ViewModeEnum.Detail
                     ' A zero goods value is hidden in Detail view.
                     Return If(Term3InvoiceLineID_GoodsValue = 0, False, True)
 
@@ -595,7 +595,7 @@ Partial Public Class HireViewModel
                     Return True
             End Select
             Select Case ViewMode
-                Case VM.Detail
+                Case ViewModeEnum.Detail
                     ' A zero VAT value is hidden in Detail view, whatever the goods value is.
                     Return If(Term3InvoiceLineID_VATValue = 0, False, True)
 
@@ -642,7 +642,7 @@ Partial Public Class HireViewModel
                     Return True
             End Select
             Select Case ViewMode
-                Case VM.Detail
+                Case ViewModeEnum.Detail
                     ' As with the discount text, Nothing and "" compare equal here, so a null
                     ' or blank narrative is hidden in Detail view.
                     Return If(Term3InvoiceLineID_Narrative = "", False, True)

@@ -55,7 +55,7 @@ Partial Public Class HireViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' Both branches return True, so unless user code hides it, the ledger code is
                     ' shown in every mode.
-                    If ViewMode = DataProxy.ActiveRecordDetailsMode.EditMode Then
+                    If ViewMode = ViewModeEnum.EditMode Then
                         Return True
                     Else
                         Return True
@@ -107,7 +107,7 @@ Partial Public Class HireViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' As with LedgerCode, the field is shown in every mode unless user code hides
                     ' it.
-                    If ViewMode = DataProxy.ActiveRecordDetailsMode.EditMode Then
+                    If ViewMode = ViewModeEnum.EditMode Then
                         Return True
                     Else
                         Return True
@@ -215,7 +215,7 @@ Partial Public Class HireViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' Shown in every mode unless user code hides it. A missing lookup still
                     ' displays, as "Manual".
-                    If ViewMode = DataProxy.ActiveRecordDetailsMode.EditMode Then
+                    If ViewMode = ViewModeEnum.EditMode Then
                         Return True
                     Else
                         Return True
@@ -525,7 +525,7 @@ Partial Public Class HireViewModel
                 ' Only edit mode hides an empty value. Every other view mode shows the field even
                 ' when it is Nothing.
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = DataProxy.ActiveRecordDetailsMode.EditMode Then
+                    If ViewMode = ViewModeEnum.EditMode Then
                         ' SourceID is nullable, so a missing lookup and an unset value both give
                         ' Nothing. Both hide the field in edit mode; in other modes it is always
                         ' shown.
@@ -580,7 +580,7 @@ Partial Public Class HireViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = DataProxy.ActiveRecordDetailsMode.EditMode Then
+                    If ViewMode = ViewModeEnum.EditMode Then
                         ' As with SourceID, a missing lookup and an unset rate both hide the field
                         ' in edit mode only.
                         If Term4InvoiceLineID_ActivityRate Is Nothing = True Then
@@ -634,7 +634,7 @@ Partial Public Class HireViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = DataProxy.ActiveRecordDetailsMode.EditMode Then
+                    If ViewMode = ViewModeEnum.EditMode Then
                         ' A missing lookup and an unset pupil both give Nothing here, and both
                         ' hide the field in edit mode only.
                         If Term4InvoiceLineID_PupilID Is Nothing = True Then
@@ -721,7 +721,7 @@ Partial Public Class HireViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' Both branches return True, so the transaction ID is shown in every mode
                     ' unless user code hides it.
-                    If ViewMode = DataProxy.ActiveRecordDetailsMode.EditMode Then
+                    If ViewMode = ViewModeEnum.EditMode Then
                         Return True
                     Else
                         Return True
@@ -773,7 +773,7 @@ Partial Public Class HireViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = DataProxy.ActiveRecordDetailsMode.EditMode Then
+                    If ViewMode = ViewModeEnum.EditMode Then
                         ' 0 also comes back when the lookup is missing, because Return Nothing on
                         ' an Integer yields 0. In edit mode both cases hide the field. Design mode
                         ' returns 1, so the field stays visible in the designer.
@@ -831,7 +831,7 @@ Partial Public Class HireViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' Shown in every mode unless user code hides it. A missing lookup shows the
                     ' default Guid.
-                    If ViewMode = DataProxy.ActiveRecordDetailsMode.EditMode Then
+                    If ViewMode = ViewModeEnum.EditMode Then
                         Return True
                     Else
                         Return True
@@ -894,7 +894,7 @@ Partial Public Class HireViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = DataProxy.ActiveRecordDetailsMode.EditMode Then
+                    If ViewMode = ViewModeEnum.EditMode Then
                         ' Comparing a Decimal to Nothing tests for 0. In edit mode a stored rate
                         ' of 0 is therefore hidden, just like a missing lookup.
                         If Term5InvoiceLineID_VATRate = Nothing Then
@@ -979,7 +979,7 @@ Partial Public Class HireViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = DataProxy.ActiveRecordDetailsMode.EditMode Then
+                    If ViewMode = ViewModeEnum.EditMode Then
                         ' In Visual Basic, Nothing compares equal to "". This hides the field in
                         ' edit mode both when the reference is empty and when the lookup is
                         ' missing and the getter returned Nothing.
@@ -1040,7 +1040,7 @@ Partial Public Class HireViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = DataProxy.ActiveRecordDetailsMode.EditMode Then
+                    If ViewMode = ViewModeEnum.EditMode Then
                         ' As with Reference, this covers an empty description and a Nothing from a
                         ' missing lookup alike.
                         If Term4InvoiceLineID_CalculationDsc = "" Then

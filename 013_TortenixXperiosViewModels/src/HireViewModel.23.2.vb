@@ -18,7 +18,7 @@ Partial Public Class HireViewModel
             ' text. The key passed to the hook must stay equal to the property name without the
             ' _Label suffix.
             If Not UserGetLabelDsc("Term4InvoiceLineID_TransID", value) Then
-                value = [Shared].ViewModels.XperiosLanguage.GetLanguageString("TransID", "Trans ID")
+                value = XperiosLanguage.GetLanguageString("TransID", "Trans ID")
             End If
             Return value
         End Get
@@ -63,7 +63,7 @@ Partial Public Class HireViewModel
         Get
             Dim value As String = ""
             If Not UserGetLabelDsc("Term4InvoiceLineID_TransLineNo", value) Then
-                value = [Shared].ViewModels.XperiosLanguage.GetLanguageString("TransLineNo", "Trans Line No")
+                value = XperiosLanguage.GetLanguageString("TransLineNo", "Trans Line No")
             End If
             Return value
         End Get
@@ -115,7 +115,7 @@ Partial Public Class HireViewModel
         Get
             Dim value As String = ""
             If Not UserGetLabelDsc("Term4InvoiceLineID_VATCode", value) Then
-                value = [Shared].ViewModels.XperiosLanguage.GetLanguageString("VATCode", "VATCode")
+                value = XperiosLanguage.GetLanguageString("VATCode", "VATCode")
             End If
             Return value
         End Get
@@ -171,7 +171,7 @@ Partial Public Class HireViewModel
         Get
             Dim value As String = ""
             If Not UserGetLabelDsc("Term4InvoiceLineID_VATRate", value) Then
-                value = [Shared].ViewModels.XperiosLanguage.GetLanguageString("VATRate", "VATRate")
+                value = XperiosLanguage.GetLanguageString("VATRate", "VATRate")
             End If
             Return value
         End Get
@@ -236,7 +236,7 @@ Partial Public Class HireViewModel
         Get
             Dim value As String = ""
             If Not UserGetLabelDsc("Term4InvoiceLineID_Cost", value) Then
-                value = [Shared].ViewModels.XperiosLanguage.GetLanguageString("Cost", "Cost")
+                value = XperiosLanguage.GetLanguageString("Cost", "Cost")
             End If
             Return value
         End Get
@@ -288,7 +288,7 @@ Partial Public Class HireViewModel
         Get
             Dim value As String = ""
             If Not UserGetLabelDsc("Term4InvoiceLineID_Subsidy", value) Then
-                value = [Shared].ViewModels.XperiosLanguage.GetLanguageString("Subsidy", "Subsidy")
+                value = XperiosLanguage.GetLanguageString("Subsidy", "Subsidy")
             End If
             Return value
         End Get
@@ -345,7 +345,7 @@ Partial Public Class HireViewModel
         Get
             Dim value As String = ""
             If Not UserGetLabelDsc("Term4InvoiceLineID_SubsidyAmt", value) Then
-                value = [Shared].ViewModels.XperiosLanguage.GetLanguageString("SubsidyAmt", "Subsidy Amt")
+                value = XperiosLanguage.GetLanguageString("SubsidyAmt", "Subsidy Amt")
             End If
             Return value
         End Get

@@ -216,13 +216,6 @@ Partial Public Class HireViewModel
 
 
 
-    Private Sub PupilViewModelPropertyChanged(sender As Object, e As System.ComponentModel.PropertyChangedEventArgs)
-        Select Case e.PropertyName
-            Case "ContactConsentViewModelCollection"
-                RaisePropertyChanged(NameOf(PupilConsentDetails_Visible))
-        End Select
-    End Sub
-
 
 
 

@@ -219,15 +219,15 @@ Partial Public Class HireViewModel
 #Region "Lookups"
 
     Friend Async Function LoadTeachersAsync() As Task
-        Dim reply As Tortenix.Core.ServerReplyContext = Await Me.LoadLookupTeacherAsync()
+        Dim reply As Tortenix.Xperios.Core.ServerReplyContext = Await Me.LoadLookupTeacherAsync()
     End Function
 
     Friend Async Function LoadSchoolsAsync() As Task
-        Dim reply As Tortenix.Core.ServerReplyContext = Await Me.LoadLookupSchoolAsync()
+        Dim reply As Tortenix.Xperios.Core.ServerReplyContext = Await Me.LoadLookupSchoolAsync()
     End Function
 
     Friend Async Function LoadCentresAsync() As Task
-        Dim reply As Tortenix.Core.ServerReplyContext = Await Me.LoadLookupCentreAsync()
+        Dim reply As Tortenix.Xperios.Core.ServerReplyContext = Await Me.LoadLookupCentreAsync()
     End Function
 
     Friend Async Function ReloadAssignmentsAsync() As Task
@@ -235,11 +235,11 @@ Partial Public Class HireViewModel
     End Function
 
     Friend Async Function LoadHireLookupAsync() As Task
-        Dim reply As Tortenix.Core.ServerReplyContext = Await Me.LoadHireAsync()
+        Dim reply As Tortenix.Xperios.Core.ServerReplyContext = Await Me.LoadHireAsync()
     End Function
 
     Friend Async Function LoadRelatedInvoicesAsync() As Task
-        Dim reply As Tortenix.Core.ServerReplyContext = Await Me.LoadLookupDLInvoiceAsync()
+        Dim reply As Tortenix.Xperios.Core.ServerReplyContext = Await Me.LoadLookupDLInvoiceAsync()
         ' The selection is taken only after the lookup has been awaited, so it reflects the
         ' fresh RelatedInvoices. Any earlier current item is overwritten, and it becomes
         ' Nothing when there are no related invoices.

@@ -250,14 +250,6 @@ Partial Public Class HireViewModel
 #Region "Load Data Functions"
 
 
-    ''' <summary>
-    ''' For an Integer parameter, Optional = Nothing means 0, so both overloads default to a
-    ''' mask of 0.
-    ''' </summary>
-    Public Overrides Async Function GetItemAsync(ID As Guid, Optional IncludeDependantsMask As Integer = Nothing) As Task(Of ServerReplyContext)
-        Dim HireProxy As New HireProxy
-        Return Await HireProxy.GetHireAsync(ID, IncludeDependantsMask)
-    End Function
     Protected Friend Async Function GetLinkedTablesAsync() As Task(Of ServerReplyContext)
         Return Await LoadDependantsAsync()
     End Function

@@ -12,7 +12,7 @@ Public Class IssueTeamViewModel
             '
             'Check if this is design mode, if so return the default value
             '
-            If (XperiosViewModel.Bootstrapper.IsDesignMode) Then
+            If (Bootstrapper.IsDesignMode) Then
                 ' In design mode a fixed default is returned and neither the data model nor the
                 ' lookup model is read.
                 Return False
@@ -125,7 +125,7 @@ Public Class IssueTeamViewModel
             '
             'Check if this is design mode, if so return the default value
             '
-            If (XperiosViewModel.Bootstrapper.IsDesignMode) Then
+            If (Bootstrapper.IsDesignMode) Then
                 ' In design mode the empty Guid is returned, the same value returned when neither
                 ' model is present.
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
@@ -232,7 +232,7 @@ Public Class IssueTeamViewModel
             '
             'Check if this is design mode, if so return the default value
             '
-            If (XperiosViewModel.Bootstrapper.IsDesignMode) Then
+            If (Bootstrapper.IsDesignMode) Then
                 Return "(IssueTeamDsc Value)"
             End If
 
@@ -342,7 +342,7 @@ Public Class IssueTeamViewModel
             '
             'Check if this is design mode, if so return the default value
             '
-            If (XperiosViewModel.Bootstrapper.IsDesignMode) Then
+            If (Bootstrapper.IsDesignMode) Then
                 Return False
             End If
 
@@ -446,7 +446,7 @@ Public Class IssueTeamViewModel
             '
             'Check if this is design mode, if so return the default value
             '
-            If (XperiosViewModel.Bootstrapper.IsDesignMode) Then
+            If (Bootstrapper.IsDesignMode) Then
                 Return "AB"
             End If
 

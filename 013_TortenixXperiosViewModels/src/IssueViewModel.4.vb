@@ -45,7 +45,7 @@ Partial Public Class IssueViewModel
 					' With no user decision, an empty field is hidden only in ModifyItem mode.
 					' Every other view mode shows it whatever its content.
 					Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-						If Me.ViewMode = Tortenix.Core.ViewModels.BaseViewModel.ViewModes.ModifyItem Then
+						If Me.ViewMode = ViewModeEnum.ModifyItem Then
 							' VB string equality treats Nothing as equal to "", so this also hides
 							' the field when no contact is loaded and the value is Nothing.
 							If Me.AllocatedToContactID_Mobile1 = "" Then Return False
@@ -95,7 +95,7 @@ Partial Public Class IssueViewModel
 					Case TortenixCoreEnums.CheckVisibilityEnum.Show
 						Return True
 					Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-						If Me.ViewMode = Tortenix.Core.ViewModels.BaseViewModel.ViewModes.ModifyItem Then
+						If Me.ViewMode = ViewModeEnum.ModifyItem Then
 							If Me.AllocatedToContactID_Mobile2 = "" Then Return False
 						End If
 						Return True
@@ -134,7 +134,7 @@ Partial Public Class IssueViewModel
 					Case TortenixCoreEnums.CheckVisibilityEnum.Show
 						Return True
 					Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-						If Me.ViewMode = Tortenix.Core.ViewModels.BaseViewModel.ViewModes.ModifyItem Then
+						If Me.ViewMode = ViewModeEnum.ModifyItem Then
 							If Me.AllocatedToContactID_AddressLine1 = "" Then Return False
 						End If
 						Return True
@@ -173,7 +173,7 @@ Partial Public Class IssueViewModel
 					Case TortenixCoreEnums.CheckVisibilityEnum.Show
 						Return True
 					Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-						If Me.ViewMode = Tortenix.Core.ViewModels.BaseViewModel.ViewModes.ModifyItem Then
+						If Me.ViewMode = ViewModeEnum.ModifyItem Then
 							If Me.AllocatedToContactID_AddressLine2 = "" Then Return False
 						End If
 						Return True
@@ -212,7 +212,7 @@ Partial Public Class IssueViewModel
 					Case TortenixCoreEnums.CheckVisibilityEnum.Show
 						Return True
 					Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-						If Me.ViewMode = Tortenix.Core.ViewModels.BaseViewModel.ViewModes.ModifyItem Then
+						If Me.ViewMode = ViewModeEnum.ModifyItem Then
 							If Me.AllocatedToContactID_Town = "" Then Return False
 						End If
 						Return True
@@ -251,7 +251,7 @@ Partial Public Class IssueViewModel
 					Case TortenixCoreEnums.CheckVisibilityEnum.Show
 						Return True
 					Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-						If Me.ViewMode = Tortenix.Core.ViewModels.BaseViewModel.ViewModes.ModifyItem Then
+						If Me.ViewMode = ViewModeEnum.ModifyItem Then
 							If Me.AllocatedToContactID_County = "" Then Return False
 						End If
 						Return True
@@ -290,7 +290,7 @@ Partial Public Class IssueViewModel
 					Case TortenixCoreEnums.CheckVisibilityEnum.Show
 						Return True
 					Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-						If Me.ViewMode = Tortenix.Core.ViewModels.BaseViewModel.ViewModes.ModifyItem Then
+						If Me.ViewMode = ViewModeEnum.ModifyItem Then
 							If Me.AllocatedToContactID_PostCode = "" Then Return False
 						End If
 						Return True
@@ -329,7 +329,7 @@ Partial Public Class IssueViewModel
 					Case TortenixCoreEnums.CheckVisibilityEnum.Show
 						Return True
 					Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-						If Me.ViewMode = Tortenix.Core.ViewModels.BaseViewModel.ViewModes.ModifyItem Then
+						If Me.ViewMode = ViewModeEnum.ModifyItem Then
 							If Me.AllocatedToContactID_CountryCode = "" Then Return False
 						End If
 						Return True
@@ -385,7 +385,7 @@ Partial Public Class IssueViewModel
 					Case TortenixCoreEnums.CheckVisibilityEnum.Show
 						Return True
 					Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-						If Me.ViewMode = Tortenix.Core.ViewModels.BaseViewModel.ViewModes.ModifyItem Then
+						If Me.ViewMode = ViewModeEnum.ModifyItem Then
 							' Nothing for a Date is Date.MinValue. In ModifyItem mode this hides
 							' the field when the contact is missing, and also when the stored date
 							' is MinValue.
@@ -444,7 +444,7 @@ Partial Public Class IssueViewModel
 					Case TortenixCoreEnums.CheckVisibilityEnum.Show
 						Return True
 					Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-						If Me.ViewMode = Tortenix.Core.ViewModels.BaseViewModel.ViewModes.ModifyItem Then
+						If Me.ViewMode = ViewModeEnum.ModifyItem Then
 							' For this nullable date, "empty" means HasValue is False rather than
 							' a comparison with "".
 							If Not Me.AllocatedToContactID_ActiveToDate.HasValue Then Return False
@@ -537,7 +537,7 @@ Partial Public Class IssueViewModel
 					Case TortenixCoreEnums.CheckVisibilityEnum.Show
 						Return True
 					Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-						If Me.ViewMode = Tortenix.Core.ViewModels.BaseViewModel.ViewModes.ModifyItem Then
+						If Me.ViewMode = ViewModeEnum.ModifyItem Then
 							' Category 0 counts as empty, so in ModifyItem mode the field is
 							' hidden when the category is "None" or no contact is loaded, unless
 							' user code returns Show.
@@ -798,7 +798,7 @@ Partial Public Class IssueViewModel
 					Case TortenixCoreEnums.CheckVisibilityEnum.Show
 						Return True
 					Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-						If Me.ViewMode = Tortenix.Core.ViewModels.BaseViewModel.ViewModes.ModifyItem Then
+						If Me.ViewMode = ViewModeEnum.ModifyItem Then
 							If Me.AllocatedToContactID_Notes = "" Then Return False
 						End If
 						Return True
@@ -839,7 +839,7 @@ Partial Public Class IssueViewModel
 					Case TortenixCoreEnums.CheckVisibilityEnum.Show
 						Return True
 					Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-						If Me.ViewMode = Tortenix.Core.ViewModels.BaseViewModel.ViewModes.ModifyItem Then
+						If Me.ViewMode = ViewModeEnum.ModifyItem Then
 							' In ModifyItem mode the field is hidden when the Guid is absent,
 							' which includes the case where no contact is loaded.
 							If Not Me.AllocatedToContactID_ZendevioContactID.HasValue Then Return False

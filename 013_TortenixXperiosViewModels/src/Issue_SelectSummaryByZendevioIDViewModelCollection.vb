@@ -48,8 +48,8 @@ Public Class Issue_SelectSummaryByZendevioIDViewModelCollection
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
     End Sub
 
-    Public Overloads Async Function GetItemsAsync(ByVal ContactID As System.Guid, ByVal RaisedByZendevioID As System.Guid) As Task(Of Tortenix.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.Issue_SelectSummaryByZendevioIDModel))
-        Dim ServerReply As Tortenix.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.Issue_SelectSummaryByZendevioIDModel) = Await New Tortenix.Xperios.DataProxy.IssueProxy(Me.UseMaster, False).SelectSummaryByZendevioIDAsync(ContactID, RaisedByZendevioID)
+    Public Overloads Async Function GetItemsAsync(ByVal ContactID As System.Guid, ByVal RaisedByZendevioID As System.Guid) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.Issue_SelectSummaryByZendevioIDModel))
+        Dim ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.Issue_SelectSummaryByZendevioIDModel) = Await New Tortenix.Xperios.DataProxy.IssueProxy(Me.UseMaster, False).SelectSummaryByZendevioIDAsync(ContactID, RaisedByZendevioID)
         Await Me.LoadListAsync(ServerReply)
 
         ' The reply is returned because loading the list does not report failure; callers must
@@ -57,7 +57,7 @@ Public Class Issue_SelectSummaryByZendevioIDViewModelCollection
         Return ServerReply
     End Function
 
-    Private Overloads Async Function LoadListAsync(ByVal ServerReply As Tortenix.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.Issue_SelectSummaryByZendevioIDModel)) As Task
+    Private Overloads Async Function LoadListAsync(ByVal ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.Issue_SelectSummaryByZendevioIDModel)) As Task
         If ServerReply.Success Then
             ' The list is cleared only on a successful reply; after a failure the previous
             ' items stay.

@@ -546,11 +546,11 @@ Partial Public Class LKConfigurationViewModel
 				' The Byte value is compared against the enum members, so a stored value that
 				' matches none of them falls through to the empty string.
 				Select Case CalculateTeacherTravel
-					Case Enums.CalculateTeacherTravelEnum.None
+					Case ConfigurationModel.CalculateTeacherTravelEnum.None
 						Return "None"
-					Case Enums.CalculateTeacherTravelEnum.HomeToHome
+					Case ConfigurationModel.CalculateTeacherTravelEnum.HomeToHome
 						Return "Home to Home"
-					Case Enums.CalculateTeacherTravelEnum.TravelBaseToTravelBase
+					Case ConfigurationModel.CalculateTeacherTravelEnum.TravelBaseToTravelBase
 						Return "Travel Base to Travel Base"
 					Case Else
 						Return "" ' This should not happen!

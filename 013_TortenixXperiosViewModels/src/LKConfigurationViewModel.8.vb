@@ -118,7 +118,7 @@ Partial Public Class LKConfigurationViewModel
             ' In design mode, or before a model is attached, this returns CentreTuition rather
             ' than zero. The designer preview therefore has one category set, the _Formatted
             ' text reads "Centre Tuition", and _Visible stays True under an unspecified rule.
-            If (Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing) Then Return TortenixCoreEnums.ServiceTypeCategoryGroupEnum.CentreTuition
+            If (Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing) Then Return RemissionModel.ServiceTypeCategoryGroupEnum.CentreTuition
             ' The model is read on every call and nothing is cached. Each flag test in the
             ' _Formatted property goes back to LKConfigurationModel through this getter.
             Return LKConfigurationModel.PupilConsent3ServiceTypeCategoryGroup
@@ -147,42 +147,42 @@ Partial Public Class LKConfigurationViewModel
                 ' in the value. For a single-bit member this is the same as a non-zero And.
                 ' Bits that match none of the nine members listed here add nothing to the
                 ' text.
-                If (Me.PupilConsent3ServiceTypeCategoryGroup And TortenixCoreEnums.ServiceTypeCategoryGroupEnum.CentreTuition) = TortenixCoreEnums.ServiceTypeCategoryGroupEnum.CentreTuition Then
+                If (Me.PupilConsent3ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.CentreTuition) = RemissionModel.ServiceTypeCategoryGroupEnum.CentreTuition Then
                     ' The separator goes in front of every name except the first, so a single
                     ' flag gives a bare name and no trailing " And " is left. For example,
                     ' CentreTuition plus Exams gives "Centre Tuition And Exams".
                     If vValue <> "" Then vValue = vValue & " And "
                     vValue = vValue & "Centre Tuition"
                 End If
-                If (Me.PupilConsent3ServiceTypeCategoryGroup And TortenixCoreEnums.ServiceTypeCategoryGroupEnum.Exams) = TortenixCoreEnums.ServiceTypeCategoryGroupEnum.Exams Then
+                If (Me.PupilConsent3ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.Exams) = RemissionModel.ServiceTypeCategoryGroupEnum.Exams Then
                     If vValue <> "" Then vValue = vValue & " And "
                     vValue = vValue & "Exams"
                 End If
-                If (Me.PupilConsent3ServiceTypeCategoryGroup And TortenixCoreEnums.ServiceTypeCategoryGroupEnum.ResourceHire) = TortenixCoreEnums.ServiceTypeCategoryGroupEnum.ResourceHire Then
+                If (Me.PupilConsent3ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.ResourceHire) = RemissionModel.ServiceTypeCategoryGroupEnum.ResourceHire Then
                     If vValue <> "" Then vValue = vValue & " And "
                     vValue = vValue & "Resource Hire"
                 End If
-                If (Me.PupilConsent3ServiceTypeCategoryGroup And TortenixCoreEnums.ServiceTypeCategoryGroupEnum.SchoolTuition) = TortenixCoreEnums.ServiceTypeCategoryGroupEnum.SchoolTuition Then
+                If (Me.PupilConsent3ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.SchoolTuition) = RemissionModel.ServiceTypeCategoryGroupEnum.SchoolTuition Then
                     If vValue <> "" Then vValue = vValue & " And "
                     vValue = vValue & "School Tuition"
                 End If
-                If (Me.PupilConsent3ServiceTypeCategoryGroup And TortenixCoreEnums.ServiceTypeCategoryGroupEnum.Studies) = TortenixCoreEnums.ServiceTypeCategoryGroupEnum.Studies Then
+                If (Me.PupilConsent3ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.Studies) = RemissionModel.ServiceTypeCategoryGroupEnum.Studies Then
                     If vValue <> "" Then vValue = vValue & " And "
                     vValue = vValue & "Studies"
                 End If
-                If (Me.PupilConsent3ServiceTypeCategoryGroup And TortenixCoreEnums.ServiceTypeCategoryGroupEnum.Auditions) = TortenixCoreEnums.ServiceTypeCategoryGroupEnum.Auditions Then
+                If (Me.PupilConsent3ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.Auditions) = RemissionModel.ServiceTypeCategoryGroupEnum.Auditions Then
                     If vValue <> "" Then vValue = vValue & " And "
                     vValue = vValue & "Auditions"
                 End If
-                If (Me.PupilConsent3ServiceTypeCategoryGroup And TortenixCoreEnums.ServiceTypeCategoryGroupEnum.HomeTuition) = TortenixCoreEnums.ServiceTypeCategoryGroupEnum.HomeTuition Then
+                If (Me.PupilConsent3ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.HomeTuition) = RemissionModel.ServiceTypeCategoryGroupEnum.HomeTuition Then
                     If vValue <> "" Then vValue = vValue & " And "
                     vValue = vValue & "HomeTuition"
                 End If
-                If (Me.PupilConsent3ServiceTypeCategoryGroup And TortenixCoreEnums.ServiceTypeCategoryGroupEnum.Events) = TortenixCoreEnums.ServiceTypeCategoryGroupEnum.Events Then
+                If (Me.PupilConsent3ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.Events) = RemissionModel.ServiceTypeCategoryGroupEnum.Events Then
                     If vValue <> "" Then vValue = vValue & " And "
                     vValue = vValue & "Events"
                 End If
-                If (Me.PupilConsent3ServiceTypeCategoryGroup And TortenixCoreEnums.ServiceTypeCategoryGroupEnum.GroupMembership) = TortenixCoreEnums.ServiceTypeCategoryGroupEnum.GroupMembership Then
+                If (Me.PupilConsent3ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.GroupMembership) = RemissionModel.ServiceTypeCategoryGroupEnum.GroupMembership Then
                     If vValue <> "" Then vValue = vValue & " And "
                     vValue = vValue & "Group Membership"
                 End If
@@ -405,7 +405,7 @@ Partial Public Class LKConfigurationViewModel
         Get
             ' Same fallback as PupilConsent3ServiceTypeCategoryGroup: CentreTuition in design
             ' mode or while no model is attached, so the preview is never empty.
-            If (Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing) Then Return TortenixCoreEnums.ServiceTypeCategoryGroupEnum.CentreTuition
+            If (Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing) Then Return RemissionModel.ServiceTypeCategoryGroupEnum.CentreTuition
             ' Read straight from the model on every call, with no caching.
             Return LKConfigurationModel.PupilConsent4ServiceTypeCategoryGroup
         End Get
@@ -427,41 +427,41 @@ Partial Public Class LKConfigurationViewModel
                 ' The all-bits test and the fixed order of checks match
                 ' PupilConsent3ServiceTypeCategoryGroup_Formatted, so both produce the same
                 ' text for the same value.
-                If (Me.PupilConsent4ServiceTypeCategoryGroup And TortenixCoreEnums.ServiceTypeCategoryGroupEnum.CentreTuition) = TortenixCoreEnums.ServiceTypeCategoryGroupEnum.CentreTuition Then
+                If (Me.PupilConsent4ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.CentreTuition) = RemissionModel.ServiceTypeCategoryGroupEnum.CentreTuition Then
                     ' Puts " And " before every name but the first. A zero value gives an
                     ' empty string.
                     If vValue <> "" Then vValue = vValue & " And "
                     vValue = vValue & "Centre Tuition"
                 End If
-                If (Me.PupilConsent4ServiceTypeCategoryGroup And TortenixCoreEnums.ServiceTypeCategoryGroupEnum.Exams) = TortenixCoreEnums.ServiceTypeCategoryGroupEnum.Exams Then
+                If (Me.PupilConsent4ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.Exams) = RemissionModel.ServiceTypeCategoryGroupEnum.Exams Then
                     If vValue <> "" Then vValue = vValue & " And "
                     vValue = vValue & "Exams"
                 End If
-                If (Me.PupilConsent4ServiceTypeCategoryGroup And TortenixCoreEnums.ServiceTypeCategoryGroupEnum.ResourceHire) = TortenixCoreEnums.ServiceTypeCategoryGroupEnum.ResourceHire Then
+                If (Me.PupilConsent4ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.ResourceHire) = RemissionModel.ServiceTypeCategoryGroupEnum.ResourceHire Then
                     If vValue <> "" Then vValue = vValue & " And "
                     vValue = vValue & "Resource Hire"
                 End If
-                If (Me.PupilConsent4ServiceTypeCategoryGroup And TortenixCoreEnums.ServiceTypeCategoryGroupEnum.SchoolTuition) = TortenixCoreEnums.ServiceTypeCategoryGroupEnum.SchoolTuition Then
+                If (Me.PupilConsent4ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.SchoolTuition) = RemissionModel.ServiceTypeCategoryGroupEnum.SchoolTuition Then
                     If vValue <> "" Then vValue = vValue & " And "
                     vValue = vValue & "School Tuition"
                 End If
-                If (Me.PupilConsent4ServiceTypeCategoryGroup And TortenixCoreEnums.ServiceTypeCategoryGroupEnum.Studies) = TortenixCoreEnums.ServiceTypeCategoryGroupEnum.Studies Then
+                If (Me.PupilConsent4ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.Studies) = RemissionModel.ServiceTypeCategoryGroupEnum.Studies Then
                     If vValue <> "" Then vValue = vValue & " And "
                     vValue = vValue & "Studies"
                 End If
-                If (Me.PupilConsent4ServiceTypeCategoryGroup And TortenixCoreEnums.ServiceTypeCategoryGroupEnum.Auditions) = TortenixCoreEnums.ServiceTypeCategoryGroupEnum.Auditions Then
+                If (Me.PupilConsent4ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.Auditions) = RemissionModel.ServiceTypeCategoryGroupEnum.Auditions Then
                     If vValue <> "" Then vValue = vValue & " And "
                     vValue = vValue & "Auditions"
                 End If
-                If (Me.PupilConsent4ServiceTypeCategoryGroup And TortenixCoreEnums.ServiceTypeCategoryGroupEnum.HomeTuition) = TortenixCoreEnums.ServiceTypeCategoryGroupEnum.HomeTuition Then
+                If (Me.PupilConsent4ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.HomeTuition) = RemissionModel.ServiceTypeCategoryGroupEnum.HomeTuition Then
                     If vValue <> "" Then vValue = vValue & " And "
                     vValue = vValue & "HomeTuition"
                 End If
-                If (Me.PupilConsent4ServiceTypeCategoryGroup And TortenixCoreEnums.ServiceTypeCategoryGroupEnum.Events) = TortenixCoreEnums.ServiceTypeCategoryGroupEnum.Events Then
+                If (Me.PupilConsent4ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.Events) = RemissionModel.ServiceTypeCategoryGroupEnum.Events Then
                     If vValue <> "" Then vValue = vValue & " And "
                     vValue = vValue & "Events"
                 End If
-                If (Me.PupilConsent4ServiceTypeCategoryGroup And TortenixCoreEnums.ServiceTypeCategoryGroupEnum.GroupMembership) = TortenixCoreEnums.ServiceTypeCategoryGroupEnum.GroupMembership Then
+                If (Me.PupilConsent4ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.GroupMembership) = RemissionModel.ServiceTypeCategoryGroupEnum.GroupMembership Then
                     If vValue <> "" Then vValue = vValue & " And "
                     vValue = vValue & "Group Membership"
                 End If
@@ -674,7 +674,7 @@ Partial Public Class LKConfigurationViewModel
         Get
             ' CentreTuition in design mode or without a model, matching the other consent
             ' groups.
-            If (Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing) Then Return TortenixCoreEnums.ServiceTypeCategoryGroupEnum.CentreTuition
+            If (Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing) Then Return RemissionModel.ServiceTypeCategoryGroupEnum.CentreTuition
             Return LKConfigurationModel.PupilConsent5ServiceTypeCategoryGroup
         End Get
     End Property
@@ -695,41 +695,41 @@ Partial Public Class LKConfigurationViewModel
                 ' Each category is listed only when all of its bits are set, in this fixed
                 ' order. For example, a value holding Studies and Events gives "Studies And
                 ' Events".
-                If (Me.PupilConsent5ServiceTypeCategoryGroup And TortenixCoreEnums.ServiceTypeCategoryGroupEnum.CentreTuition) = TortenixCoreEnums.ServiceTypeCategoryGroupEnum.CentreTuition Then
+                If (Me.PupilConsent5ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.CentreTuition) = RemissionModel.ServiceTypeCategoryGroupEnum.CentreTuition Then
                     ' The separator only goes between names, never before the first or after
                     ' the last.
                     If vValue <> "" Then vValue = vValue & " And "
                     vValue = vValue & "Centre Tuition"
                 End If
-                If (Me.PupilConsent5ServiceTypeCategoryGroup And TortenixCoreEnums.ServiceTypeCategoryGroupEnum.Exams) = TortenixCoreEnums.ServiceTypeCategoryGroupEnum.Exams Then
+                If (Me.PupilConsent5ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.Exams) = RemissionModel.ServiceTypeCategoryGroupEnum.Exams Then
                     If vValue <> "" Then vValue = vValue & " And "
                     vValue = vValue & "Exams"
                 End If
-                If (Me.PupilConsent5ServiceTypeCategoryGroup And TortenixCoreEnums.ServiceTypeCategoryGroupEnum.ResourceHire) = TortenixCoreEnums.ServiceTypeCategoryGroupEnum.ResourceHire Then
+                If (Me.PupilConsent5ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.ResourceHire) = RemissionModel.ServiceTypeCategoryGroupEnum.ResourceHire Then
                     If vValue <> "" Then vValue = vValue & " And "
                     vValue = vValue & "Resource Hire"
                 End If
-                If (Me.PupilConsent5ServiceTypeCategoryGroup And TortenixCoreEnums.ServiceTypeCategoryGroupEnum.SchoolTuition) = TortenixCoreEnums.ServiceTypeCategoryGroupEnum.SchoolTuition Then
+                If (Me.PupilConsent5ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.SchoolTuition) = RemissionModel.ServiceTypeCategoryGroupEnum.SchoolTuition Then
                     If vValue <> "" Then vValue = vValue & " And "
                     vValue = vValue & "School Tuition"
                 End If
-                If (Me.PupilConsent5ServiceTypeCategoryGroup And TortenixCoreEnums.ServiceTypeCategoryGroupEnum.Studies) = TortenixCoreEnums.ServiceTypeCategoryGroupEnum.Studies Then
+                If (Me.PupilConsent5ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.Studies) = RemissionModel.ServiceTypeCategoryGroupEnum.Studies Then
                     If vValue <> "" Then vValue = vValue & " And "
                     vValue = vValue & "Studies"
                 End If
-                If (Me.PupilConsent5ServiceTypeCategoryGroup And TortenixCoreEnums.ServiceTypeCategoryGroupEnum.Auditions) = TortenixCoreEnums.ServiceTypeCategoryGroupEnum.Auditions Then
+                If (Me.PupilConsent5ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.Auditions) = RemissionModel.ServiceTypeCategoryGroupEnum.Auditions Then
                     If vValue <> "" Then vValue = vValue & " And "
                     vValue = vValue & "Auditions"
                 End If
-                If (Me.PupilConsent5ServiceTypeCategoryGroup And TortenixCoreEnums.ServiceTypeCategoryGroupEnum.HomeTuition) = TortenixCoreEnums.ServiceTypeCategoryGroupEnum.HomeTuition Then
+                If (Me.PupilConsent5ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.HomeTuition) = RemissionModel.ServiceTypeCategoryGroupEnum.HomeTuition Then
                     If vValue <> "" Then vValue = vValue & " And "
                     vValue = vValue & "HomeTuition"
                 End If
-                If (Me.PupilConsent5ServiceTypeCategoryGroup And TortenixCoreEnums.ServiceTypeCategoryGroupEnum.Events) = TortenixCoreEnums.ServiceTypeCategoryGroupEnum.Events Then
+                If (Me.PupilConsent5ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.Events) = RemissionModel.ServiceTypeCategoryGroupEnum.Events Then
                     If vValue <> "" Then vValue = vValue & " And "
                     vValue = vValue & "Events"
                 End If
-                If (Me.PupilConsent5ServiceTypeCategoryGroup And TortenixCoreEnums.ServiceTypeCategoryGroupEnum.GroupMembership) = TortenixCoreEnums.ServiceTypeCategoryGroupEnum.GroupMembership Then
+                If (Me.PupilConsent5ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.GroupMembership) = RemissionModel.ServiceTypeCategoryGroupEnum.GroupMembership Then
                     If vValue <> "" Then vValue = vValue & " And "
                     vValue = vValue & "Group Membership"
                 End If
@@ -940,7 +940,7 @@ Partial Public Class LKConfigurationViewModel
         Get
             ' The same non-zero design-time default as the other groups, so any dependent
             ' _Visible check shows the field in the designer.
-            If (Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing) Then Return TortenixCoreEnums.ServiceTypeCategoryGroupEnum.CentreTuition
+            If (Bootstrapper.IsDesignMode OrElse LKConfigurationModel Is Nothing) Then Return RemissionModel.ServiceTypeCategoryGroupEnum.CentreTuition
             ' Read from the model on every call.
             Return LKConfigurationModel.PupilConsent6ServiceTypeCategoryGroup
         End Get

@@ -50,7 +50,7 @@ Public Class LKEventViewModel
             ' Design mode is tested first, so the designer always gets the sample value even
             ' when a model has been set. OrElse stops before LKEventModel is read in that
             ' case. Every value getter below repeats this guard.
-            If ApplicationBootstrapper.Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
+            If Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
                 ' The same fixed sample Guid is returned in design mode and whenever no event
                 ' is loaded. This value alone cannot tell an empty view model apart from a
                 ' loaded one.
@@ -102,7 +102,7 @@ Public Class LKEventViewModel
 
     Public ReadOnly Property EventDsc As String Implements ILKEventViewModel.EventDsc
         Get
-            If ApplicationBootstrapper.Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
+            If Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
                 ' This sample text is not empty. With no model loaded, EventDsc_Visible
                 ' therefore shows the field, and DisplayName falls back to this text.
                 Return "(EventDsc Value)"
@@ -149,7 +149,7 @@ Public Class LKEventViewModel
 
     Public ReadOnly Property CentreID As Guid Implements ILKEventViewModel.CentreID
         Get
-            If ApplicationBootstrapper.Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
+            If Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
                 ' Same fixed sample Guid as ID: returned in design mode and when no event is
                 ' loaded.
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
@@ -189,7 +189,7 @@ Public Class LKEventViewModel
 
     Public ReadOnly Property VenueDsc As String Implements ILKEventViewModel.VenueDsc
         Get
-            If ApplicationBootstrapper.Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
+            If Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
                 ' Non-empty sample text, so VenueDsc_Visible shows the field when no event is
                 ' loaded.
                 Return "(VenueDsc Value)"
@@ -237,7 +237,7 @@ Public Class LKEventViewModel
     ''' </summary>
     Public ReadOnly Property VenueRoom As Guid? Implements ILKEventViewModel.VenueRoom
         Get
-            If ApplicationBootstrapper.Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
+            If Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
                 ' A non-null sample Guid is returned here. With no model, VenueRoom_Visible
                 ' therefore shows the field, as for the text fields.
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
@@ -290,7 +290,7 @@ Public Class LKEventViewModel
 
     Public ReadOnly Property StartDate As Date Implements ILKEventViewModel.StartDate
         Get
-            If ApplicationBootstrapper.Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
+            If Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
                 ' Visual Basic converts this string literal to a Date on return. The result is
                 ' a fixed sample start date for the designer and for an unloaded view model.
                 Return "01-Jan-2000"
@@ -350,7 +350,7 @@ Public Class LKEventViewModel
 
     Public ReadOnly Property EndDate As Date Implements ILKEventViewModel.EndDate
         Get
-            If ApplicationBootstrapper.Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
+            If Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
                 ' Same sample date as StartDate, so in the designer both show the same day.
                 Return "01-Jan-2000"
             End If
@@ -405,7 +405,7 @@ Public Class LKEventViewModel
 
     Public ReadOnly Property AcademicYear As Guid Implements ILKEventViewModel.AcademicYear
         Get
-            If ApplicationBootstrapper.Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
+            If Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
                 ' AcademicYear is not nullable, so it falls back to the fixed sample Guid like
                 ' CentreID.
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
@@ -444,7 +444,7 @@ Public Class LKEventViewModel
 
     Public ReadOnly Property Frequency As String Implements ILKEventViewModel.Frequency
         Get
-            If ApplicationBootstrapper.Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
+            If Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
                 ' Sample code "B", so Frequency_Formatted shows "BiWeekly" in the designer and
                 ' for an unloaded view model.
                 Return "B"
@@ -625,7 +625,7 @@ Public Class LKEventViewModel
 
     Public ReadOnly Property FullDsc As String Implements ILKEventViewModel.FullDsc
         Get
-            If ApplicationBootstrapper.Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
+            If Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
                 ' Non-empty sample text, so FullDsc_Visible shows the field with no model
                 ' loaded.
                 Return "(FullDsc Value)"
@@ -670,7 +670,7 @@ Public Class LKEventViewModel
 
     Public ReadOnly Property Audience As String Implements ILKEventViewModel.Audience
         Get
-            If ApplicationBootstrapper.Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
+            If Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
                 ' Non-empty sample text, so the audience is shown by default with no model
                 ' loaded.
                 Return "(Audience Value)"
@@ -713,7 +713,7 @@ Public Class LKEventViewModel
 
     Public ReadOnly Property ActivitySection As Guid? Implements ILKEventViewModel.ActivitySection
         Get
-            If ApplicationBootstrapper.Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
+            If Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
                 ' A non-null sample Guid, so ActivitySection_Visible shows the field with no
                 ' model.
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
@@ -763,7 +763,7 @@ Public Class LKEventViewModel
 
     Public ReadOnly Property ActivityLevel As Guid? Implements ILKEventViewModel.ActivityLevel
         Get
-            If ApplicationBootstrapper.Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
+            If Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
                 ' A non-null sample Guid, so ActivityLevel_Visible shows the field with no
                 ' model.
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
@@ -812,7 +812,7 @@ Public Class LKEventViewModel
 
     Public ReadOnly Property EventCode As String Implements ILKEventViewModel.EventCode
         Get
-            If ApplicationBootstrapper.Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
+            If Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
                 ' Non-empty sample text, so the code is shown by default with no model loaded.
                 Return "(EventCode Value)"
             End If
@@ -854,7 +854,7 @@ Public Class LKEventViewModel
 
     Public ReadOnly Property MinimumRequirements As String Implements ILKEventViewModel.MinimumRequirements
         Get
-            If ApplicationBootstrapper.Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
+            If Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
                 ' Non-empty sample text for the designer and for an unloaded view model.
                 Return "(MinimumRequirements Value)"
             End If
@@ -896,7 +896,7 @@ Public Class LKEventViewModel
 
     Public ReadOnly Property Instructions As String Implements ILKEventViewModel.Instructions
         Get
-            If ApplicationBootstrapper.Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
+            If Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
                 ' Non-empty sample text for the designer and for an unloaded view model.
                 Return "(Instructions Value)"
             End If
@@ -942,7 +942,7 @@ Public Class LKEventViewModel
     ''' </summary>
     Public ReadOnly Property AgeFrom As Byte Implements ILKEventViewModel.AgeFrom
         Get
-            If ApplicationBootstrapper.Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
+            If Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
                 ' Sample age 1, the same for AgeFrom and AgeTo.
                 Return 1
             End If
@@ -981,7 +981,7 @@ Public Class LKEventViewModel
 
     Public ReadOnly Property AgeTo As Byte Implements ILKEventViewModel.AgeTo
         Get
-            If ApplicationBootstrapper.Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
+            If Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
                 ' Same sample as AgeFrom, so the designer shows a range of 1 to 1.
                 Return 1
             End If
@@ -1019,7 +1019,7 @@ Public Class LKEventViewModel
 
     Public ReadOnly Property ServiceType As Guid Implements ILKEventViewModel.ServiceType
         Get
-            If ApplicationBootstrapper.Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
+            If Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
                 ' ServiceType is not nullable, so it falls back to the fixed sample Guid.
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             End If
@@ -1060,7 +1060,7 @@ Public Class LKEventViewModel
     ''' </summary>
     Public ReadOnly Property Cost As Decimal Implements ILKEventViewModel.Cost
         Get
-            If ApplicationBootstrapper.Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
+            If Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
                 ' Sample amount 1.00 for the designer and for an unloaded view model.
                 Return 1.00
             End If
@@ -1115,7 +1115,7 @@ Public Class LKEventViewModel
 
     Public ReadOnly Property Deposit As Decimal Implements ILKEventViewModel.Deposit
         Get
-            If ApplicationBootstrapper.Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
+            If Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
                 Return 1.00
             End If
             Return LKEventModel.Deposit
@@ -1167,7 +1167,7 @@ Public Class LKEventViewModel
 
     Public ReadOnly Property LeadDelegateCost As Decimal Implements ILKEventViewModel.LeadDelegateCost
         Get
-            If ApplicationBootstrapper.Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
+            If Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
                 Return 1.00
             End If
             Return LKEventModel.LeadDelegateCost
@@ -1219,7 +1219,7 @@ Public Class LKEventViewModel
 
     Public ReadOnly Property AdditionalInformationForm As Guid? Implements ILKEventViewModel.AdditionalInformationForm
         Get
-            If ApplicationBootstrapper.Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
+            If Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
                 ' A non-null sample Guid, so the form field is shown by default with no model.
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             End If
@@ -1267,7 +1267,7 @@ Public Class LKEventViewModel
 
     Public ReadOnly Property Capacity As Integer Implements ILKEventViewModel.Capacity
         Get
-            If ApplicationBootstrapper.Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
+            If Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
                 ' Sample capacity 1 for the designer and for an unloaded view model.
                 Return 1
             End If
@@ -1310,7 +1310,7 @@ Public Class LKEventViewModel
 
     Public ReadOnly Property Threshold As Integer Implements ILKEventViewModel.Threshold
         Get
-            If ApplicationBootstrapper.Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
+            If Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
                 ' Sample threshold 1 for the designer and for an unloaded view model.
                 Return 1
             End If
@@ -1355,7 +1355,7 @@ Public Class LKEventViewModel
     ''' </summary>
     Public ReadOnly Property OverCapacityOption As Byte Implements ILKEventViewModel.OverCapacityOption
         Get
-            If ApplicationBootstrapper.Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
+            If Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
                 ' Sample 2, so OverCapacityOption_Formatted shows "Allow" in the designer.
                 Return 2
             End If
@@ -1456,7 +1456,7 @@ Public Class LKEventViewModel
 
     Public ReadOnly Property LedgerCode As Guid Implements ILKEventViewModel.LedgerCode
         Get
-            If ApplicationBootstrapper.Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
+            If Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
                 ' LedgerCode is not nullable, so it falls back to the fixed sample Guid.
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             End If
@@ -1494,7 +1494,7 @@ Public Class LKEventViewModel
 
     Public ReadOnly Property EventStatus As String Implements ILKEventViewModel.EventStatus
         Get
-            If ApplicationBootstrapper.Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
+            If Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
                 ' Sample "C", so EventStatus_Formatted shows "Cancelled" in the designer and
                 ' for an unloaded view model.
                 Return "C"
@@ -1627,7 +1627,7 @@ Public Class LKEventViewModel
 
     Public ReadOnly Property ActivityCancelReason As Guid? Implements ILKEventViewModel.ActivityCancelReason
         Get
-            If ApplicationBootstrapper.Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
+            If Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
                 ' A non-null sample Guid, so the cancel reason is shown by default with no
                 ' model, whatever EventStatus is.
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
@@ -1677,7 +1677,7 @@ Public Class LKEventViewModel
 
     Public ReadOnly Property CreatedBy As Guid? Implements ILKEventViewModel.CreatedBy
         Get
-            If ApplicationBootstrapper.Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
+            If Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
                 ' A non-null sample Guid, so CreatedBy is shown by default with no model.
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             End If
@@ -1725,7 +1725,7 @@ Public Class LKEventViewModel
 
     Public ReadOnly Property ApprovedBy As Guid? Implements ILKEventViewModel.ApprovedBy
         Get
-            If ApplicationBootstrapper.Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
+            If Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
                 ' A non-null sample Guid, so ApprovedBy is shown by default with no model.
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             End If
@@ -1773,7 +1773,7 @@ Public Class LKEventViewModel
 
     Public ReadOnly Property VATCode As Guid Implements ILKEventViewModel.VATCode
         Get
-            If ApplicationBootstrapper.Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
+            If Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
                 ' VATCode is not nullable, so it falls back to the fixed sample Guid.
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             End If
@@ -1812,7 +1812,7 @@ Public Class LKEventViewModel
 
     Public ReadOnly Property ApplicantsRequireApproval As Boolean Implements ILKEventViewModel.ApplicantsRequireApproval
         Get
-            If ApplicationBootstrapper.Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
+            If Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
                 ' The sample is False, so the designer shows the flag unticked.
                 Return False
             End If
@@ -1851,7 +1851,7 @@ Public Class LKEventViewModel
 
     Public ReadOnly Property EvidenceRequired As Integer Implements ILKEventViewModel.EvidenceRequired
         Get
-            If ApplicationBootstrapper.Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
+            If Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
                 ' Sample 0, which EvidenceRequired_Formatted renders as "Not Required".
                 Return 0
             End If
@@ -1978,7 +1978,7 @@ Public Class LKEventViewModel
 
     Public ReadOnly Property EvidenceDsc As String Implements ILKEventViewModel.EvidenceDsc
         Get
-            If ApplicationBootstrapper.Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
+            If Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
                 ' Non-empty sample text for the designer and for an unloaded view model.
                 Return "(EvidenceDsc Value)"
             End If
@@ -2021,7 +2021,7 @@ Public Class LKEventViewModel
 
     Public ReadOnly Property PrimaryTeacherID As Guid? Implements ILKEventViewModel.PrimaryTeacherID
         Get
-            If ApplicationBootstrapper.Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
+            If Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
                 ' A non-null sample Guid, so the teacher field is shown by default with no
                 ' model.
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
@@ -2070,7 +2070,7 @@ Public Class LKEventViewModel
 
     Public ReadOnly Property OpenDate As Date Implements ILKEventViewModel.OpenDate
         Get
-            If ApplicationBootstrapper.Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
+            If Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
                 ' Same sample date as StartDate for the designer and for an unloaded view
                 ' model.
                 Return "01-Jan-2000"
@@ -2125,7 +2125,7 @@ Public Class LKEventViewModel
 
     Public ReadOnly Property CloseDate As Date Implements ILKEventViewModel.CloseDate
         Get
-            If ApplicationBootstrapper.Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
+            If Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
                 ' Same sample date as OpenDate, so the designer shows a window that opens and
                 ' closes on one day.
                 Return "01-Jan-2000"
@@ -2179,7 +2179,7 @@ Public Class LKEventViewModel
 
     Public ReadOnly Property OfferInstallments As Boolean Implements ILKEventViewModel.OfferInstallments
         Get
-            If ApplicationBootstrapper.Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
+            If Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
                 Return False
             End If
             Return LKEventModel.OfferInstallments
@@ -2217,7 +2217,7 @@ Public Class LKEventViewModel
 
     Public ReadOnly Property PaymentDueBy As Date Implements ILKEventViewModel.PaymentDueBy
         Get
-            If ApplicationBootstrapper.Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
+            If Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
                 ' Same sample date as the other dates, for the designer and for an unloaded
                 ' view model.
                 Return "01-Jan-2000"
@@ -2272,7 +2272,7 @@ Public Class LKEventViewModel
 
     Public ReadOnly Property RequestExperience As Boolean Implements ILKEventViewModel.RequestExperience
         Get
-            If ApplicationBootstrapper.Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
+            If Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
                 Return False
             End If
             Return LKEventModel.RequestExperience
@@ -2310,7 +2310,7 @@ Public Class LKEventViewModel
 
     Public ReadOnly Property RequestReason As Boolean Implements ILKEventViewModel.RequestReason
         Get
-            If ApplicationBootstrapper.Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
+            If Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
                 Return False
             End If
             Return LKEventModel.RequestReason
@@ -2348,7 +2348,7 @@ Public Class LKEventViewModel
 
     Public ReadOnly Property ImageExists As Boolean Implements ILKEventViewModel.ImageExists
         Get
-            If ApplicationBootstrapper.Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
+            If Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
                 ' False in design mode, so the designer never assumes an image is present.
                 Return False
             End If
@@ -2385,7 +2385,7 @@ Public Class LKEventViewModel
 
     Public ReadOnly Property ReportDiscipline As Guid? Implements ILKEventViewModel.ReportDiscipline
         Get
-            If ApplicationBootstrapper.Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
+            If Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
                 ' A non-null sample Guid, so ReportDiscipline is shown by default with no
                 ' model.
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
@@ -2434,7 +2434,7 @@ Public Class LKEventViewModel
 
     Public ReadOnly Property ExperienceQuestion As String Implements ILKEventViewModel.ExperienceQuestion
         Get
-            If ApplicationBootstrapper.Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
+            If Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
                 Return "(ExperienceQuestion Value)"
             End If
             Return LKEventModel.ExperienceQuestion
@@ -2476,7 +2476,7 @@ Public Class LKEventViewModel
 
     Public ReadOnly Property ReasonQuestion As String Implements ILKEventViewModel.ReasonQuestion
         Get
-            If ApplicationBootstrapper.Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
+            If Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
                 Return "(ReasonQuestion Value)"
             End If
             Return LKEventModel.ReasonQuestion
@@ -2518,7 +2518,7 @@ Public Class LKEventViewModel
 
     Public ReadOnly Property Tags As String Implements ILKEventViewModel.Tags
         Get
-            If ApplicationBootstrapper.Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
+            If Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
                 ' Tags are passed through as one string. No splitting or parsing happens here.
                 Return "(Tags Value)"
             End If
@@ -2564,7 +2564,7 @@ Public Class LKEventViewModel
     ''' </summary>
     Public Overrides ReadOnly Property Archive As Boolean
         Get
-            If ApplicationBootstrapper.Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
+            If Bootstrapper.IsDesignMode OrElse LKEventModel Is Nothing Then
                 Return False
             End If
             Return LKEventModel.Archive

@@ -92,11 +92,11 @@ Public Class LKIssueEventViewModel
             ' value falls through to the final Return False. The other _Visible properties
             ' follow this shape, except where Notspecified also checks the value.
             Select Case Me.UserCodeCheckVisibility("IssueEventID")
-                Case Pages.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Pages.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Pages.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Return True
             End Select
             Return False
@@ -132,11 +132,11 @@ Public Class LKIssueEventViewModel
     Public ReadOnly Property IssueID_Visible As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("IssueID")
-                Case Pages.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Pages.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Pages.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Return True
             End Select
             Return False
@@ -184,11 +184,11 @@ Public Class LKIssueEventViewModel
     Public ReadOnly Property RaisedByZendevioID_Visible As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("RaisedByZendevioID")
-                Case Pages.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Pages.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Pages.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' Under Notspecified, the field is hidden only when there is no Zendevio
                     ' ID. Per the summary above, that covers both true anonymity and a deleted
                     ' Zendevio.
@@ -240,11 +240,11 @@ Public Class LKIssueEventViewModel
     Public ReadOnly Property RaisedByName_Visible As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("RaisedByName")
-                Case Pages.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Pages.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Pages.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' In Visual Basic, Nothing compared with "" is True, so a null name hides
                     ' the field just as an empty one does.
                     If Me.RaisedByName = "" Then
@@ -286,11 +286,11 @@ Public Class LKIssueEventViewModel
     Public ReadOnly Property IssueEventDetail_Visible As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("IssueEventDetail")
-                Case Pages.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Pages.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Pages.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     If Me.IssueEventDetail = "" Then
                         Return False
                     Else
@@ -345,11 +345,11 @@ Public Class LKIssueEventViewModel
     Public ReadOnly Property IssueEventDateTime_Visible As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("IssueEventDateTime")
-                Case Pages.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Pages.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Pages.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' Under Notspecified, Date.MinValue is treated as unset and hidden. The
                     ' design-time placeholder of 1 Jan 2000 is not MinValue, so the field
                     ' stays visible in the designer.
@@ -422,11 +422,11 @@ Public Class LKIssueEventViewModel
     Public ReadOnly Property EventType_Visible As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("EventType")
-                Case Pages.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Pages.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Pages.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' Under Notspecified, an empty or Nothing EventType hides the field. Both
                     ' compare equal to "" in Visual Basic.
                     If Me.EventType = "" Then
@@ -447,11 +447,11 @@ Public Class LKIssueEventViewModel
             ' This flag and the three that follow do not depend on the current EventType
             ' value. Under Notspecified they are always True, whichever type the event has.
             Select Case Me.UserCodeCheckVisibility("EventType_HelpDeskPost")
-                Case Pages.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Pages.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Pages.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Return True
             End Select
             Return False
@@ -464,11 +464,11 @@ Public Class LKIssueEventViewModel
     Public ReadOnly Property EventType_PrivateNote_Visible As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("EventType_PrivateNote")
-                Case Pages.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Pages.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Pages.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Return True
             End Select
             Return False
@@ -481,11 +481,11 @@ Public Class LKIssueEventViewModel
     Public ReadOnly Property EventType_SharedNote_Visible As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("EventType_SharedNote")
-                Case Pages.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Pages.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Pages.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Return True
             End Select
             Return False
@@ -498,11 +498,11 @@ Public Class LKIssueEventViewModel
     Public ReadOnly Property EventType_UserPost_Visible As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("EventType_UserPost")
-                Case Pages.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Pages.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Pages.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Return True
             End Select
             Return False
@@ -557,11 +557,11 @@ Public Class LKIssueEventViewModel
     Public ReadOnly Property Sentiment_Visible As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("Sentiment")
-                Case Pages.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Pages.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Pages.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' A score of exactly 0 is treated as unset under Notspecified. Because the
                     ' range is 0 to 1, a genuine zero score is hidden too, unless visibility
                     ' is forced to Show.
@@ -605,11 +605,11 @@ Public Class LKIssueEventViewModel
     Public ReadOnly Property Vote_Visible As Boolean
         Get
             Select Case Me.UserCodeCheckVisibility("Vote")
-                Case Pages.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case Pages.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case Pages.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' Vote is shown under Notspecified whether it is True or False, since
                     ' False is a real answer here rather than an unset value.
                     Return True

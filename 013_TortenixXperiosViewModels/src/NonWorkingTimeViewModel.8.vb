@@ -73,7 +73,7 @@ Partial Public Class NonWorkingTimeViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Core.XperiosViewModelModelViewMode.Readonly
+                        Case TortenixCoreEnums.ViewModeEnum.Readonly
                             ' VB string equality treats Nothing and "" as equal. So in read-only
                             ' mode this hides the field both when no service type is linked and
                             ' when the text is empty.
@@ -111,7 +111,7 @@ Partial Public Class NonWorkingTimeViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Core.XperiosViewModelModelViewMode.Readonly
+                        Case TortenixCoreEnums.ViewModeEnum.Readonly
                             ' As with the withdrawal text, a Nothing or empty value hides the
                             ' field in read-only mode only. Other view modes show it even when
                             ' blank.
@@ -381,7 +381,7 @@ Partial Public Class NonWorkingTimeViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Core.XperiosViewModelModelViewMode.Readonly
+                        Case TortenixCoreEnums.ViewModeEnum.Readonly
                             ' A Nothing status and an empty status both compare equal to "", so
                             ' either one hides the field in read-only mode.
                             If ServiceType_ProgressPlansStatus = "" Then Return False
@@ -455,7 +455,7 @@ Partial Public Class NonWorkingTimeViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Core.XperiosViewModelModelViewMode.Readonly
+                        Case TortenixCoreEnums.ViewModeEnum.Readonly
                             ' A Nothing or empty text hides the field only in read-only mode. In
                             ' every other view mode the field stays visible.
                             If ServiceType_RequestChangeInfoText = "" Then Return False
@@ -622,7 +622,7 @@ Partial Public Class NonWorkingTimeViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Core.XperiosViewModelModelViewMode.Readonly
+                        Case TortenixCoreEnums.ViewModeEnum.Readonly
                             ' An Area of Nothing, which includes having no linked service type,
                             ' hides the field in read-only mode.
                             If ServiceType_Area Is Nothing Then Return False
@@ -676,7 +676,7 @@ Partial Public Class NonWorkingTimeViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Core.XperiosViewModelModelViewMode.Readonly
+                        Case TortenixCoreEnums.ViewModeEnum.Readonly
                             ' A missing invoicing date, or a missing service type, hides the field
                             ' in read-only mode. Other modes always show it.
                             If ServiceType_InvoiceFrom Is Nothing Then Return False

@@ -359,7 +359,7 @@ Partial Public Class NonWorkingTimeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' In Data view mode a field without a contact is hidden; in any other view
                     ' mode it always shows.
-                    If Me.ViewMode = Tortenix.Core.ViewModels.BaseViewModel.ViewModeEnum.Data Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Data Then
                         Dim chk As Boolean = Me.ContactID.HasValue
                         If chk = False Then
                             Return False
@@ -433,7 +433,7 @@ Partial Public Class NonWorkingTimeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Tortenix.Core.ViewModels.BaseViewModel.ViewModeEnum.Data Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Data Then
                         ' Nothing compares equal to "" in VB. A missing description and an empty
                         ' one are both hidden in Data view mode.
                         Dim chk As Boolean = Me.Description <> ""
@@ -525,7 +525,7 @@ Partial Public Class NonWorkingTimeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Tortenix.Core.ViewModels.BaseViewModel.ViewModeEnum.Data Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Data Then
                         ' MinValue stands for no date here. A date actually set to MinValue is
                         ' hidden as well.
                         Dim chk As Boolean = Me.FromDate <> DateTime.MinValue
@@ -632,7 +632,7 @@ Partial Public Class NonWorkingTimeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' In Data view mode a field without a leave type is hidden; other view modes
                     ' always show it.
-                    If Me.ViewMode = Tortenix.Core.ViewModels.BaseViewModel.ViewModeEnum.Data Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Data Then
                         Dim chk As Boolean = Me.LeaveType.HasValue
                         If chk = False Then
                             Return False
@@ -792,7 +792,7 @@ Partial Public Class NonWorkingTimeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Tortenix.Core.ViewModels.BaseViewModel.ViewModeEnum.Data Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Data Then
                         Dim chk As Boolean = Me.ServiceType.HasValue
                         If chk = False Then
                             Return False
@@ -872,7 +872,7 @@ Partial Public Class NonWorkingTimeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Tortenix.Core.ViewModels.BaseViewModel.ViewModeEnum.Data Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Data Then
                         Dim chk As Boolean = Me.ToDate <> DateTime.MinValue
                         If chk = False Then
                             Return False

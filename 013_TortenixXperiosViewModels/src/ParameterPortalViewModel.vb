@@ -23,8 +23,8 @@ Partial Public Class ParameterPortalViewModel
     ''' text. This field allows 255; AgeOfResponsibilityText, EnrolText and FooterBandText allow
     ''' 4000, and EnrolPageTitle 250.
     ''' </summary>
-    <VSEditor(DataTable:="tblParameterPortal",
-              PropertyName:="AccessRequirementSubText",
+    <VSEditor("tblParameterPortal",
+              "AccessRequirementSubText",
               MaxLength:=255)>
     Public Property AccessRequirementSubText As String
         Get
@@ -90,7 +90,7 @@ Partial Public Class ParameterPortalViewModel
                     Select Case ViewMode
                         ' In Modify mode an empty text hides the field. Every other view mode
                         ' shows it whatever it holds.
-                        Case BaseCardViewModel.ViewModes.Modify
+                        Case TortenixCoreEnums.ViewModes.Modify
                             ' In Visual Basic, comparing Nothing with "" gives True, so a
                             ' missing model or a null text counts as empty here.
                             If AccessRequirementSubText = "" Then
@@ -126,8 +126,8 @@ Partial Public Class ParameterPortalViewModel
     ''' Same pattern as AccessRequirementSubText: placeholder in design mode, Nothing without a
     ''' model, and 255 characters as editor metadata only.
     ''' </summary>
-    <VSEditor(DataTable:="tblParameterPortal",
-              PropertyName:="AccessRequirementText",
+    <VSEditor("tblParameterPortal",
+              "AccessRequirementText",
               MaxLength:=255)>
     Public Property AccessRequirementText As String
         Get
@@ -176,7 +176,7 @@ Partial Public Class ParameterPortalViewModel
                     Select Case ViewMode
                         ' Hidden in Modify mode when null or empty; shown in other modes
                         ' unless user code decides otherwise.
-                        Case BaseCardViewModel.ViewModes.Modify
+                        Case TortenixCoreEnums.ViewModes.Modify
                             If AccessRequirementText = "" Then
                                 Return False
                             Else
@@ -206,8 +206,8 @@ Partial Public Class ParameterPortalViewModel
     ''' Same pattern as the other texts, with a 255-character editor limit that the setter does
     ''' not enforce.
     ''' </summary>
-    <VSEditor(DataTable:="tblParameterPortal",
-              PropertyName:="AdditionalMedicalSubText",
+    <VSEditor("tblParameterPortal",
+              "AdditionalMedicalSubText",
               MaxLength:=255)>
     Public Property AdditionalMedicalSubText As String
         Get
@@ -254,7 +254,7 @@ Partial Public Class ParameterPortalViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case BaseCardViewModel.ViewModes.Modify
+                        Case TortenixCoreEnums.ViewModes.Modify
                             ' Null and empty both hide the field in Modify mode, because of
                             ' the Visual Basic string comparison.
                             If AdditionalMedicalSubText = "" Then
@@ -285,8 +285,8 @@ Partial Public Class ParameterPortalViewModel
     ''' <summary>
     ''' Same pattern as the other texts, with a 255-character editor limit.
     ''' </summary>
-    <VSEditor(DataTable:="tblParameterPortal",
-              PropertyName:="AdditionalMedicalText",
+    <VSEditor("tblParameterPortal",
+              "AdditionalMedicalText",
               MaxLength:=255)>
     Public Property AdditionalMedicalText As String
         Get
@@ -333,7 +333,7 @@ Partial Public Class ParameterPortalViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case BaseCardViewModel.ViewModes.Modify
+                        Case TortenixCoreEnums.ViewModes.Modify
                             ' Null and empty both hide the field in Modify mode.
                             If AdditionalMedicalText = "" Then
                                 Return False
@@ -363,8 +363,8 @@ Partial Public Class ParameterPortalViewModel
     ''' <summary>
     ''' Allows 4000 characters in the editor. The setter does not check the length.
     ''' </summary>
-    <VSEditor(DataTable:="tblParameterPortal",
-              PropertyName:="AgeOfResponsibilityText",
+    <VSEditor("tblParameterPortal",
+              "AgeOfResponsibilityText",
               MaxLength:=4000)>
     Public Property AgeOfResponsibilityText As String
         Get
@@ -411,7 +411,7 @@ Partial Public Class ParameterPortalViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case BaseCardViewModel.ViewModes.Modify
+                        Case TortenixCoreEnums.ViewModes.Modify
                             ' Null and empty both hide the field in Modify mode.
                             If AgeOfResponsibilityText = "" Then
                                 Return False
@@ -438,8 +438,8 @@ Partial Public Class ParameterPortalViewModel
 
 #Region "CanSelectFromCatalog"
 
-    <VSEditor(DataTable:="tblParameterPortal",
-              PropertyName:="CanSelectFromCatalog")>
+    <VSEditor("tblParameterPortal",
+              "CanSelectFromCatalog")>
     Public Property CanSelectFromCatalog As Boolean
         Get
             If Bootstrapper.IsDesignMode Then
@@ -507,8 +507,8 @@ Partial Public Class ParameterPortalViewModel
 
 #Region "DetailedMedicalForm"
 
-    <VSEditor(DataTable:="tblParameterPortal",
-              PropertyName:="DetailedMedicalForm")>
+    <VSEditor("tblParameterPortal",
+              "DetailedMedicalForm")>
     Public Property DetailedMedicalForm As Guid?
         Get
             ' In design mode a fixed non-null value is returned, so
@@ -602,7 +602,7 @@ Partial Public Class ParameterPortalViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case BaseCardViewModel.ViewModes.Modify
+                        Case TortenixCoreEnums.ViewModes.Modify
                             ' Unlike the text fields, an unset form is tested with HasValue
                             ' rather than by comparing with an empty string.
                             If Not DetailedMedicalForm.HasValue Then
@@ -634,8 +634,8 @@ Partial Public Class ParameterPortalViewModel
     ''' Allows 250 characters in the editor, five fewer than the 255 of the shorter texts above.
     ''' The setter does not check the length.
     ''' </summary>
-    <VSEditor(DataTable:="tblParameterPortal",
-              PropertyName:="EnrolPageTitle",
+    <VSEditor("tblParameterPortal",
+              "EnrolPageTitle",
               MaxLength:=250)>
     Public Property EnrolPageTitle As String
         Get
@@ -682,7 +682,7 @@ Partial Public Class ParameterPortalViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case BaseCardViewModel.ViewModes.Modify
+                        Case TortenixCoreEnums.ViewModes.Modify
                             ' Null and empty both hide the title in Modify mode.
                             If EnrolPageTitle = "" Then
                                 Return False
@@ -712,8 +712,8 @@ Partial Public Class ParameterPortalViewModel
     ''' <summary>
     ''' Allows 4000 characters in the editor. The setter does not check the length.
     ''' </summary>
-    <VSEditor(DataTable:="tblParameterPortal",
-              PropertyName:="EnrolText",
+    <VSEditor("tblParameterPortal",
+              "EnrolText",
               MaxLength:=4000)>
     Public Property EnrolText As String
         Get
@@ -760,7 +760,7 @@ Partial Public Class ParameterPortalViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case BaseCardViewModel.ViewModes.Modify
+                        Case TortenixCoreEnums.ViewModes.Modify
                             ' Null and empty both hide the field in Modify mode.
                             If EnrolText = "" Then
                                 Return False
@@ -790,8 +790,8 @@ Partial Public Class ParameterPortalViewModel
     ''' <summary>
     ''' Same Boolean pattern as CanSelectFromCatalog: False in design mode and without a model.
     ''' </summary>
-    <VSEditor(DataTable:="tblParameterPortal",
-              PropertyName:="FilterSchoolsByTown")>
+    <VSEditor("tblParameterPortal",
+              "FilterSchoolsByTown")>
     Public Property FilterSchoolsByTown As Boolean
         Get
             If Bootstrapper.IsDesignMode Then
@@ -860,8 +860,8 @@ Partial Public Class ParameterPortalViewModel
     ''' <summary>
     ''' Allows 4000 characters in the editor. The setter does not check the length.
     ''' </summary>
-    <VSEditor(DataTable:="tblParameterPortal",
-              PropertyName:="FooterBandText",
+    <VSEditor("tblParameterPortal",
+              "FooterBandText",
               MaxLength:=4000)>
     Public Property FooterBandText As String
         Get
@@ -908,7 +908,7 @@ Partial Public Class ParameterPortalViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case BaseCardViewModel.ViewModes.Modify
+                        Case TortenixCoreEnums.ViewModes.Modify
                             ' Null and empty both hide the footer text in Modify mode.
                             If FooterBandText = "" Then
                                 Return False

@@ -74,7 +74,7 @@ Partial Public Class PaymentVehicleViewModel
             Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                 ' With no user rule, read mode hides empty fields, while every other view mode
                 ' shows them even when empty.
-                If ViewMode = VerticalSlice.Core.ViewModeEnum.Read Then
+                If ViewMode = TortenixCoreEnums.ViewModeEnum.Read Then
                     ' In VB, Nothing = "" is True, so a Nothing value hides the field in read mode
                     ' just as an empty string does.
                     If EventPaymentType = "" Then ub = False Else ub = True
@@ -145,7 +145,7 @@ Partial Public Class PaymentVehicleViewModel
             Case TortenixCoreEnums.CheckVisibilityEnum.Hide : ub = False
             Case TortenixCoreEnums.CheckVisibilityEnum.Show : ub = True
             Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                If ViewMode = VerticalSlice.Core.ViewModeEnum.Read Then
+                If ViewMode = TortenixCoreEnums.ViewModeEnum.Read Then
                     ' A Nothing or empty expiry hides the field in read mode.
                     If Expires = "" Then ub = False Else ub = True
                 Else
@@ -228,7 +228,7 @@ Partial Public Class PaymentVehicleViewModel
             Case TortenixCoreEnums.CheckVisibilityEnum.Hide : ub = False
             Case TortenixCoreEnums.CheckVisibilityEnum.Show : ub = True
             Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                If ViewMode = VerticalSlice.Core.ViewModeEnum.Read Then
+                If ViewMode = TortenixCoreEnums.ViewModeEnum.Read Then
                     ' Zero counts as empty, so a fee of exactly 0 is hidden in read mode, as it is
                     ' when no ItemModel exists.
                     If Fee = 0D Then ub = False Else ub = True
@@ -304,7 +304,7 @@ Partial Public Class PaymentVehicleViewModel
             Case TortenixCoreEnums.CheckVisibilityEnum.Hide : ub = False
             Case TortenixCoreEnums.CheckVisibilityEnum.Show : ub = True
             Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                If ViewMode = VerticalSlice.Core.ViewModeEnum.Read Then
+                If ViewMode = TortenixCoreEnums.ViewModeEnum.Read Then
                     ' A goods value of exactly 0 is hidden in read mode.
                     If GoodsValue = 0D Then ub = False Else ub = True
                 Else
@@ -372,7 +372,7 @@ Partial Public Class PaymentVehicleViewModel
             Case TortenixCoreEnums.CheckVisibilityEnum.Hide : ub = False
             Case TortenixCoreEnums.CheckVisibilityEnum.Show : ub = True
             Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                If ViewMode = VerticalSlice.Core.ViewModeEnum.Read Then
+                If ViewMode = TortenixCoreEnums.ViewModeEnum.Read Then
                     ' Empty or Nothing digits hide the field in read mode.
                     If Last4Digits = "" Then ub = False Else ub = True
                 Else
@@ -447,7 +447,7 @@ Partial Public Class PaymentVehicleViewModel
             Case TortenixCoreEnums.CheckVisibilityEnum.Hide : ub = False
             Case TortenixCoreEnums.CheckVisibilityEnum.Show : ub = True
             Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                If ViewMode = VerticalSlice.Core.ViewModeEnum.Read Then
+                If ViewMode = TortenixCoreEnums.ViewModeEnum.Read Then
                     ' A zero bursary amount is hidden in read mode but shown in every other view
                     ' mode.
                     If LinkedBursary1Amt = 0D Then ub = False Else ub = True
@@ -521,7 +521,7 @@ Partial Public Class PaymentVehicleViewModel
             Case TortenixCoreEnums.CheckVisibilityEnum.Hide : ub = False
             Case TortenixCoreEnums.CheckVisibilityEnum.Show : ub = True
             Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                If ViewMode = VerticalSlice.Core.ViewModeEnum.Read Then
+                If ViewMode = TortenixCoreEnums.ViewModeEnum.Read Then
                     ' A zero amount is hidden in read mode.
                     If LinkedBursary2Amt = 0D Then ub = False Else ub = True
                 Else
@@ -594,7 +594,7 @@ Partial Public Class PaymentVehicleViewModel
             Case TortenixCoreEnums.CheckVisibilityEnum.Hide : ub = False
             Case TortenixCoreEnums.CheckVisibilityEnum.Show : ub = True
             Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                If ViewMode = VerticalSlice.Core.ViewModeEnum.Read Then
+                If ViewMode = TortenixCoreEnums.ViewModeEnum.Read Then
                     ' A zero delivery amount is hidden in read mode.
                     If LinkedDeliveryAmount = 0D Then ub = False Else ub = True
                 Else
@@ -667,7 +667,7 @@ Partial Public Class PaymentVehicleViewModel
             Case TortenixCoreEnums.CheckVisibilityEnum.Hide : ub = False
             Case TortenixCoreEnums.CheckVisibilityEnum.Show : ub = True
             Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                If ViewMode = VerticalSlice.Core.ViewModeEnum.Read Then
+                If ViewMode = TortenixCoreEnums.ViewModeEnum.Read Then
                     ' A zero deposit is hidden in read mode.
                     If LinkedDepositAmt = 0D Then ub = False Else ub = True
                 Else
@@ -740,7 +740,7 @@ Partial Public Class PaymentVehicleViewModel
             Case TortenixCoreEnums.CheckVisibilityEnum.Hide : ub = False
             Case TortenixCoreEnums.CheckVisibilityEnum.Show : ub = True
             Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                If ViewMode = VerticalSlice.Core.ViewModeEnum.Read Then
+                If ViewMode = TortenixCoreEnums.ViewModeEnum.Read Then
                     ' A zero discount amount is hidden in read mode.
                     If LinkedDiscountCodeAmt = 0D Then ub = False Else ub = True
                 Else
@@ -813,7 +813,7 @@ Partial Public Class PaymentVehicleViewModel
             Case TortenixCoreEnums.CheckVisibilityEnum.Hide : ub = False
             Case TortenixCoreEnums.CheckVisibilityEnum.Show : ub = True
             Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                If ViewMode = VerticalSlice.Core.ViewModeEnum.Read Then
+                If ViewMode = TortenixCoreEnums.ViewModeEnum.Read Then
                     ' A zero linked fee is hidden in read mode.
                     If LinkedFee = 0D Then ub = False Else ub = True
                 Else

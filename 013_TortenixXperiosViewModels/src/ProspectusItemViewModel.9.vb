@@ -26,7 +26,7 @@ Partial Public Class ProspectusItemViewModel
 
                     ' Outside Create mode the field is shown whether or not it holds a value. Only
                     ' Create mode hides empty values.
-                    If ViewMode <> ModelHelpers.ViewModeEnum.Create Then
+                    If ViewMode <> TortenixCoreEnums.ViewModeEnum.Create Then
                         Return True
                     End If
 
@@ -110,7 +110,7 @@ Partial Public Class ProspectusItemViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
-                    If ViewMode <> ModelHelpers.ViewModeEnum.Create Then
+                    If ViewMode <> TortenixCoreEnums.ViewModeEnum.Create Then
                         Return True
                     End If
 
@@ -186,7 +186,7 @@ Partial Public Class ProspectusItemViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
-                    If ViewMode <> ModelHelpers.ViewModeEnum.Create Then
+                    If ViewMode <> TortenixCoreEnums.ViewModeEnum.Create Then
                         Return True
                     End If
 
@@ -260,7 +260,7 @@ Partial Public Class ProspectusItemViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
-                    If ViewMode <> ModelHelpers.ViewModeEnum.Create Then
+                    If ViewMode <> TortenixCoreEnums.ViewModeEnum.Create Then
                         Return True
                     End If
 
@@ -349,7 +349,7 @@ Partial Public Class ProspectusItemViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
-                    If ViewMode <> ModelHelpers.ViewModeEnum.Create Then
+                    If ViewMode <> TortenixCoreEnums.ViewModeEnum.Create Then
                         Return True
                     End If
 
@@ -433,7 +433,7 @@ Partial Public Class ProspectusItemViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
-                    If ViewMode = ModelHelpers.ViewModeEnum.Create Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Create Then
                         Return True
                     Else
                         Return True
@@ -493,7 +493,7 @@ Partial Public Class ProspectusItemViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
-                    If ViewMode <> ModelHelpers.ViewModeEnum.Create Then
+                    If ViewMode <> TortenixCoreEnums.ViewModeEnum.Create Then
                         Return True
                     End If
 
@@ -579,7 +579,7 @@ Partial Public Class ProspectusItemViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
-                    If ViewMode <> ModelHelpers.ViewModeEnum.Create Then
+                    If ViewMode <> TortenixCoreEnums.ViewModeEnum.Create Then
                         Return True
                     End If
 
@@ -763,7 +763,7 @@ Partial Public Class ProspectusItemViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
-                    If ViewMode <> ModelHelpers.ViewModeEnum.Create Then
+                    If ViewMode <> TortenixCoreEnums.ViewModeEnum.Create Then
                         Return True
                     End If
 
@@ -968,7 +968,7 @@ Partial Public Class ProspectusItemViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
-                    If ViewMode <> ModelHelpers.ViewModeEnum.Create Then
+                    If ViewMode <> TortenixCoreEnums.ViewModeEnum.Create Then
                         Return True
                     End If
 

@@ -31,7 +31,7 @@ Partial Public Class PupilSchoolViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' When no user rule applies, edit mode hides a field whose value is empty,
                     ' while every other view mode shows it whatever its value.
-                    If Me.ViewMode = Tortenix.Xperios.Core.ControlRowViewMode.EditMode Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.EditMode Then
                         ' VB's = on strings treats Nothing as equal to "", so a missing value and
                         ' an empty string both hide the field here.
                         If Me.PupilID_EducationEstablishment = "" Then Return False Else Return True
@@ -104,7 +104,7 @@ Partial Public Class PupilSchoolViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Tortenix.Xperios.Core.ControlRowViewMode.EditMode Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.EditMode Then
                         ' Nullable values are tested with Is Nothing rather than against "", so
                         ' any stored date keeps the field visible in edit mode.
                         If Me.PupilID_ContactShareInfoQuestionDate Is Nothing Then Return False Else Return True
@@ -150,7 +150,7 @@ Partial Public Class PupilSchoolViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' The boolean consent flags have no empty state, so this If has no effect on
                     ' the result. Under Notspecified they are shown in every view mode.
-                    If Me.ViewMode = Tortenix.Xperios.Core.ControlRowViewMode.EditMode Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.EditMode Then
                     Else
                     End If
                     ' This line is reached for every view mode, so Notspecified always shows this
@@ -195,7 +195,7 @@ Partial Public Class PupilSchoolViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' Like Contact1ShareInfoAllowed, this flag is shown in every view mode when no
                     ' user rule applies, whether or not it is set.
-                    If Me.ViewMode = Tortenix.Xperios.Core.ControlRowViewMode.EditMode Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.EditMode Then
                     Else
                     End If
                     Return True
@@ -243,7 +243,7 @@ Partial Public Class PupilSchoolViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Tortenix.Xperios.Core.ControlRowViewMode.EditMode Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.EditMode Then
                         If Me.PupilID_NationalityCode = "" Then Return False Else Return True
                     Else
                         Return True
@@ -287,7 +287,7 @@ Partial Public Class PupilSchoolViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Tortenix.Xperios.Core.ControlRowViewMode.EditMode Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.EditMode Then
                         ' Is Nothing tests only for a missing Guid. Any Guid value, including one
                         ' that matches no lookup entry, counts as present and keeps the field
                         ' shown.
@@ -354,7 +354,7 @@ Partial Public Class PupilSchoolViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Tortenix.Xperios.Core.ControlRowViewMode.EditMode Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.EditMode Then
                         ' A missing birth date hides this field in edit mode only; in any other
                         ' mode the label still shows, and DOB_Formatted then returns "".
                         If Me.PupilID_DOB Is Nothing Then Return False Else Return True
@@ -398,7 +398,7 @@ Partial Public Class PupilSchoolViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Tortenix.Xperios.Core.ControlRowViewMode.EditMode Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.EditMode Then
                         If Me.PupilID_Gender Is Nothing Then Return False Else Return True
                     Else
                         Return True
@@ -444,7 +444,7 @@ Partial Public Class PupilSchoolViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Tortenix.Xperios.Core.ControlRowViewMode.EditMode Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.EditMode Then
                         If Me.PupilID_FirstName = "" Then Return False Else Return True
                     Else
                         Return True
@@ -486,7 +486,7 @@ Partial Public Class PupilSchoolViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Tortenix.Xperios.Core.ControlRowViewMode.EditMode Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.EditMode Then
                         If Me.PupilID_AddressLine1 = "" Then Return False Else Return True
                     Else
                         Return True
@@ -528,7 +528,7 @@ Partial Public Class PupilSchoolViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Tortenix.Xperios.Core.ControlRowViewMode.EditMode Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.EditMode Then
                         If Me.PupilID_AddressLine2 = "" Then Return False Else Return True
                     Else
                         Return True
@@ -570,7 +570,7 @@ Partial Public Class PupilSchoolViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Tortenix.Xperios.Core.ControlRowViewMode.EditMode Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.EditMode Then
                         If Me.PupilID_Town = "" Then Return False Else Return True
                     Else
                         Return True
@@ -612,7 +612,7 @@ Partial Public Class PupilSchoolViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Tortenix.Xperios.Core.ControlRowViewMode.EditMode Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.EditMode Then
                         If Me.PupilID_County = "" Then Return False Else Return True
                     Else
                         Return True
@@ -654,7 +654,7 @@ Partial Public Class PupilSchoolViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Tortenix.Xperios.Core.ControlRowViewMode.EditMode Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.EditMode Then
                         If Me.PupilID_PostCode = "" Then Return False Else Return True
                     Else
                         Return True
@@ -700,7 +700,7 @@ Partial Public Class PupilSchoolViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Tortenix.Xperios.Core.ControlRowViewMode.EditMode Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.EditMode Then
                         If Me.PupilID_CountryCode = "" Then Return False Else Return True
                     Else
                         Return True
@@ -742,7 +742,7 @@ Partial Public Class PupilSchoolViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Tortenix.Xperios.Core.ControlRowViewMode.EditMode Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.EditMode Then
                         If Me.PupilID_Email = "" Then Return False Else Return True
                     Else
                         Return True
@@ -784,7 +784,7 @@ Partial Public Class PupilSchoolViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Tortenix.Xperios.Core.ControlRowViewMode.EditMode Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.EditMode Then
                         If Me.PupilID_Mobile1 = "" Then Return False Else Return True
                     Else
                         Return True
@@ -826,7 +826,7 @@ Partial Public Class PupilSchoolViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Tortenix.Xperios.Core.ControlRowViewMode.EditMode Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.EditMode Then
                         If Me.PupilID_LandLine1 = "" Then Return False Else Return True
                     Else
                         Return True
@@ -868,7 +868,7 @@ Partial Public Class PupilSchoolViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Tortenix.Xperios.Core.ControlRowViewMode.EditMode Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.EditMode Then
                         ' This is the same nullable test as EthnicGroup and Gender: only a missing
                         ' Guid hides the field in edit mode.
                         If Me.PupilID_ZendevioContactID Is Nothing Then Return False Else Return True
@@ -915,7 +915,7 @@ Partial Public Class PupilSchoolViewModel
                     ' Like the consent flags, this boolean is shown in every view mode when no
                     ' user rule applies, so a pupil with communication unblocked still shows the
                     ' field.
-                    If Me.ViewMode = Tortenix.Xperios.Core.ControlRowViewMode.EditMode Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.EditMode Then
                     Else
                     End If
                     Return True
@@ -949,7 +949,7 @@ Partial Public Class PupilSchoolViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Tortenix.Xperios.Core.ControlRowViewMode.EditMode Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.EditMode Then
                     Else
                     End If
                     ' This line is always reached for Notspecified, so Archive is shown in every

@@ -80,7 +80,7 @@ Partial Public Class PurchaseViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Enums.ViewFormMode.Edit
+                        Case TortenixCoreEnums.ViewModeEnum.Edit
                             ' In Edit mode an empty date hides the field. In every other mode the
                             ' field shows even when blank.
                             If Not AcademicYear_OpenOrganisationInvoicing.HasValue Then Return False
@@ -160,7 +160,7 @@ Partial Public Class PurchaseViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Enums.ViewFormMode.Edit
+                        Case TortenixCoreEnums.ViewModeEnum.Edit
                             ' When editing, a missing date hides the field.
                             If Not AcademicYear_OpenIndividualInvoicing.HasValue Then Return False
                             Return True
@@ -237,7 +237,7 @@ Partial Public Class PurchaseViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Enums.ViewFormMode.Edit
+                        Case TortenixCoreEnums.ViewModeEnum.Edit
                             ' When editing, a missing date hides the field.
                             If Not AcademicYear_OpenOrganisationApplicationInvoicing.HasValue Then Return False
                             Return True
@@ -313,7 +313,7 @@ Partial Public Class PurchaseViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Enums.ViewFormMode.Edit
+                        Case TortenixCoreEnums.ViewModeEnum.Edit
                             ' When editing, a missing date hides the field.
                             If Not AcademicYear_OpenIndividualApplicationInvoicing.HasValue Then Return False
                             Return True
@@ -375,7 +375,7 @@ Partial Public Class PurchaseViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Enums.ViewFormMode.Edit
+                        Case TortenixCoreEnums.ViewModeEnum.Edit
                             ' VB string equality treats Nothing and "" as equal. A missing rate
                             ' record and an empty description therefore both hide the field in
                             ' Edit mode.
@@ -460,7 +460,7 @@ Partial Public Class PurchaseViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Enums.ViewFormMode.Edit
+                        Case TortenixCoreEnums.ViewModeEnum.Edit
                             ' A Nothing or empty code hides the field in Edit mode, because VB's =
                             ' treats them alike.
                             If ActivityRate_ActivityRateType = "" Then Return False
@@ -652,7 +652,7 @@ Partial Public Class PurchaseViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Enums.ViewFormMode.Edit
+                        Case TortenixCoreEnums.ViewModeEnum.Edit
                             ' When editing, a Nothing or empty code hides the field.
                             If ActivityRate_ActivityRateChargeBasis = "" Then Return False
                             Return True
@@ -864,7 +864,7 @@ Partial Public Class PurchaseViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Enums.ViewFormMode.Edit
+                        Case TortenixCoreEnums.ViewModeEnum.Edit
                             ' When editing, a Nothing or empty code hides the field.
                             If ActivityRate_ActivityPlanType = "" Then Return False
                             Return True

@@ -105,7 +105,7 @@ Partial Public Class PurchaseViewModel
                 Case CheckVisibilityEnum.Notspecified
                     ' The zero test only applies in EditValue mode. In other modes a 0 is
                     ' shown.
-                    If ViewMode = XperiosEnums.enumViewMode.EditValue Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.EditValue Then
                         ' Comparing an Integer with Nothing tests for 0. In EditValue mode a
                         ' zero duration, or no rate at all, hides the field. In every other
                         ' view mode the field is shown whatever its value.
@@ -221,7 +221,7 @@ Partial Public Class PurchaseViewModel
                 Case CheckVisibilityEnum.Show
                     Return True
                 Case CheckVisibilityEnum.Notspecified
-                    If ViewMode = XperiosEnums.enumViewMode.EditValue Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.EditValue Then
                         ' In EditValue mode a ContactTimeEquiv of exactly 0 hides the field,
                         ' the same as when no rate is loaded.
                         If ActivityRate_ContactTimeEquiv = Nothing Then
@@ -270,7 +270,7 @@ Partial Public Class PurchaseViewModel
                 Case CheckVisibilityEnum.Show
                     Return True
                 Case CheckVisibilityEnum.Notspecified
-                    If ViewMode = XperiosEnums.enumViewMode.EditValue Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.EditValue Then
                         ' A band pupil count of 0 hides this field in EditValue mode. There is
                         ' no separate test for a missing rate.
                         If ActivityRate_ContactTimeBand1Pupils = Nothing Then
@@ -329,7 +329,7 @@ Partial Public Class PurchaseViewModel
                 Case CheckVisibilityEnum.Show
                     Return True
                 Case CheckVisibilityEnum.Notspecified
-                    If ViewMode = XperiosEnums.enumViewMode.EditValue Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.EditValue Then
                         If ActivityRate_ContactTimeBand1Duration = Nothing Then
                             Return False
                         Else
@@ -385,7 +385,7 @@ Partial Public Class PurchaseViewModel
                 Case CheckVisibilityEnum.Show
                     Return True
                 Case CheckVisibilityEnum.Notspecified
-                    If ViewMode = XperiosEnums.enumViewMode.EditValue Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.EditValue Then
                         ' Band 2 follows the Band 1 rule: a zero duration hides it in
                         ' EditValue mode.
                         If ActivityRate_ContactTimeBand2Duration = Nothing Then
@@ -513,7 +513,7 @@ Partial Public Class PurchaseViewModel
                 Case CheckVisibilityEnum.Show
                     Return True
                 Case CheckVisibilityEnum.Notspecified
-                    If ViewMode = XperiosEnums.enumViewMode.EditValue Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.EditValue Then
                         ' In VB a String compared with Nothing is also equal when it is "". In
                         ' EditValue mode both a missing code and an empty code hide the field.
                         If ActivityRate_FreePeriods = Nothing Then
@@ -763,7 +763,7 @@ Partial Public Class PurchaseViewModel
                 Case CheckVisibilityEnum.Show
                     Return True
                 Case CheckVisibilityEnum.Notspecified
-                    If ViewMode = XperiosEnums.enumViewMode.EditValue Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.EditValue Then
                         ' A discount of exactly 0 hides the field in EditValue mode, so a rate
                         ' with no discount shows nothing here rather than "0.00 %".
                         If ActivityRate_DiscountIfPupilInCentreTuition = Nothing Then
@@ -824,7 +824,7 @@ Partial Public Class PurchaseViewModel
                 Case CheckVisibilityEnum.Notspecified
                     ' Zero hides in EditValue mode. A 0.0001 discount is not zero and still
                     ' shows, and may round to "0.01 %".
-                    If ViewMode = XperiosEnums.enumViewMode.EditValue Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.EditValue Then
                         If ActivityRate_DiscountIfPupilInDirectSchoolTuition = Nothing Then
                             Return False
                         Else
@@ -880,7 +880,7 @@ Partial Public Class PurchaseViewModel
                 Case CheckVisibilityEnum.Show
                     Return True
                 Case CheckVisibilityEnum.Notspecified
-                    If ViewMode = XperiosEnums.enumViewMode.EditValue Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.EditValue Then
                         If ActivityRate_DiscountIfPupilInIndirectSchoolTuition = Nothing Then
                             Return False
                         Else
@@ -936,7 +936,7 @@ Partial Public Class PurchaseViewModel
                 Case CheckVisibilityEnum.Show
                     Return True
                 Case CheckVisibilityEnum.Notspecified
-                    If ViewMode = XperiosEnums.enumViewMode.EditValue Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.EditValue Then
                         If ActivityRate_DiscountIfPupilInGroup = Nothing Then
                             Return False
                         Else

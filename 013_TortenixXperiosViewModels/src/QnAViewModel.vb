@@ -219,13 +219,13 @@ Public Class QnAViewModel
             ' ContactCategory is a bit-flag set. Names are appended in a fixed order: Teacher,
             ' Booker, Pupil, School, User. For example, Teacher plus Pupil gives the Teacher
             ' text followed by the Pupil text.
-            If (ItemModel.Metadata.ContactCategory And DataEnums.ContactCategoryEnum.Teacher) > 0 Then Formatted = Formatted.CombineWithComma(XperiosLanguage.GetLanguageString("Teacher", "Teacher"))
+            If (ItemModel.Metadata.ContactCategory And ContactModel.ContactCategoryEnum.Teacher) > 0 Then Formatted = Formatted.CombineWithComma(XperiosLanguage.GetLanguageString("Teacher", "Teacher"))
             ' The single Booker flag stands for three contact kinds, shown as
             ' "Booker/Debtor/Parent".
-            If (ItemModel.Metadata.ContactCategory And DataEnums.ContactCategoryEnum.Booker) > 0 Then Formatted = Formatted.CombineWithComma(XperiosLanguage.GetLanguageString("Booker", "Booker") & "/" & XperiosLanguage.GetLanguageString("Debtor", "Debtor") & "/" & XperiosLanguage.GetLanguageString("Parent", "Parent"))
-            If (ItemModel.Metadata.ContactCategory And DataEnums.ContactCategoryEnum.Pupil) > 0 Then Formatted = Formatted.CombineWithComma(XperiosLanguage.GetLanguageString("Pupil", "Pupil"))
-            If (ItemModel.Metadata.ContactCategory And DataEnums.ContactCategoryEnum.School) > 0 Then Formatted = Formatted.CombineWithComma(XperiosLanguage.GetLanguageString("School", "School"))
-            If (ItemModel.Metadata.ContactCategory And DataEnums.ContactCategoryEnum.User) > 0 Then Formatted = Formatted.CombineWithComma(XperiosLanguage.GetLanguageString("User", "User"))
+            If (ItemModel.Metadata.ContactCategory And ContactModel.ContactCategoryEnum.Booker) > 0 Then Formatted = Formatted.CombineWithComma(XperiosLanguage.GetLanguageString("Booker", "Booker") & "/" & XperiosLanguage.GetLanguageString("Debtor", "Debtor") & "/" & XperiosLanguage.GetLanguageString("Parent", "Parent"))
+            If (ItemModel.Metadata.ContactCategory And ContactModel.ContactCategoryEnum.Pupil) > 0 Then Formatted = Formatted.CombineWithComma(XperiosLanguage.GetLanguageString("Pupil", "Pupil"))
+            If (ItemModel.Metadata.ContactCategory And ContactModel.ContactCategoryEnum.School) > 0 Then Formatted = Formatted.CombineWithComma(XperiosLanguage.GetLanguageString("School", "School"))
+            If (ItemModel.Metadata.ContactCategory And ContactModel.ContactCategoryEnum.User) > 0 Then Formatted = Formatted.CombineWithComma(XperiosLanguage.GetLanguageString("User", "User"))
 
             Return Formatted
         End Get
@@ -235,15 +235,15 @@ Public Class QnAViewModel
         Get
             ' The masked integer converts to True when the Teacher bit is set. Other bits do
             ' not affect the result.
-            Return (ItemModel.Metadata.ContactCategory And DataEnums.ContactCategoryEnum.Teacher)
+            Return (ItemModel.Metadata.ContactCategory And ContactModel.ContactCategoryEnum.Teacher)
         End Get
         Set(value As Boolean)
             ' Or sets and And Not clears only this bit, leaving the other categories as they
             ' were. The entry is marked modified even if the bit already had this value.
             If value Then
-                ItemModel.Metadata.ContactCategory = ItemModel.Metadata.ContactCategory Or DataEnums.ContactCategoryEnum.Teacher
+                ItemModel.Metadata.ContactCategory = ItemModel.Metadata.ContactCategory Or ContactModel.ContactCategoryEnum.Teacher
             Else
-                ItemModel.Metadata.ContactCategory = ItemModel.Metadata.ContactCategory And Not DataEnums.ContactCategoryEnum.Teacher
+                ItemModel.Metadata.ContactCategory = ItemModel.Metadata.ContactCategory And Not ContactModel.ContactCategoryEnum.Teacher
             End If
 
             RaisePropertyChanged("Teacher_Checked")
@@ -253,13 +253,13 @@ Public Class QnAViewModel
 
     Public Property Booker_Checked As Boolean
         Get
-            Return (ItemModel.Metadata.ContactCategory And DataEnums.ContactCategoryEnum.Booker)
+            Return (ItemModel.Metadata.ContactCategory And ContactModel.ContactCategoryEnum.Booker)
         End Get
         Set(value As Boolean)
             If value Then
-                ItemModel.Metadata.ContactCategory = ItemModel.Metadata.ContactCategory Or DataEnums.ContactCategoryEnum.Booker
+                ItemModel.Metadata.ContactCategory = ItemModel.Metadata.ContactCategory Or ContactModel.ContactCategoryEnum.Booker
             Else
-                ItemModel.Metadata.ContactCategory = ItemModel.Metadata.ContactCategory And Not DataEnums.ContactCategoryEnum.Booker
+                ItemModel.Metadata.ContactCategory = ItemModel.Metadata.ContactCategory And Not ContactModel.ContactCategoryEnum.Booker
             End If
 
             RaisePropertyChanged("Booker_Checked")
@@ -269,13 +269,13 @@ Public Class QnAViewModel
 
     Public Property Pupil_Checked As Boolean
         Get
-            Return (ItemModel.Metadata.ContactCategory And DataEnums.ContactCategoryEnum.Pupil)
+            Return (ItemModel.Metadata.ContactCategory And ContactModel.ContactCategoryEnum.Pupil)
         End Get
         Set(value As Boolean)
             If value Then
-                ItemModel.Metadata.ContactCategory = ItemModel.Metadata.ContactCategory Or DataEnums.ContactCategoryEnum.Pupil
+                ItemModel.Metadata.ContactCategory = ItemModel.Metadata.ContactCategory Or ContactModel.ContactCategoryEnum.Pupil
             Else
-                ItemModel.Metadata.ContactCategory = ItemModel.Metadata.ContactCategory And Not DataEnums.ContactCategoryEnum.Pupil
+                ItemModel.Metadata.ContactCategory = ItemModel.Metadata.ContactCategory And Not ContactModel.ContactCategoryEnum.Pupil
             End If
 
             RaisePropertyChanged("Pupil_Checked")
@@ -285,13 +285,13 @@ Public Class QnAViewModel
 
     Public Property School_Checked As Boolean
         Get
-            Return (ItemModel.Metadata.ContactCategory And DataEnums.ContactCategoryEnum.School)
+            Return (ItemModel.Metadata.ContactCategory And ContactModel.ContactCategoryEnum.School)
         End Get
         Set(value As Boolean)
             If value Then
-                ItemModel.Metadata.ContactCategory = ItemModel.Metadata.ContactCategory Or DataEnums.ContactCategoryEnum.School
+                ItemModel.Metadata.ContactCategory = ItemModel.Metadata.ContactCategory Or ContactModel.ContactCategoryEnum.School
             Else
-                ItemModel.Metadata.ContactCategory = ItemModel.Metadata.ContactCategory And Not DataEnums.ContactCategoryEnum.School
+                ItemModel.Metadata.ContactCategory = ItemModel.Metadata.ContactCategory And Not ContactModel.ContactCategoryEnum.School
             End If
 
             RaisePropertyChanged("School_Checked")
@@ -301,13 +301,13 @@ Public Class QnAViewModel
 
     Public Property User_Checked As Boolean
         Get
-            Return (ItemModel.Metadata.ContactCategory And DataEnums.ContactCategoryEnum.User)
+            Return (ItemModel.Metadata.ContactCategory And ContactModel.ContactCategoryEnum.User)
         End Get
         Set(value As Boolean)
             If value Then
-                ItemModel.Metadata.ContactCategory = ItemModel.Metadata.ContactCategory Or DataEnums.ContactCategoryEnum.User
+                ItemModel.Metadata.ContactCategory = ItemModel.Metadata.ContactCategory Or ContactModel.ContactCategoryEnum.User
             Else
-                ItemModel.Metadata.ContactCategory = ItemModel.Metadata.ContactCategory And Not DataEnums.ContactCategoryEnum.User
+                ItemModel.Metadata.ContactCategory = ItemModel.Metadata.ContactCategory And Not ContactModel.ContactCategoryEnum.User
             End If
 
             RaisePropertyChanged("User_Checked")

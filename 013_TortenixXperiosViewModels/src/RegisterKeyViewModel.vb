@@ -179,7 +179,7 @@ Partial Public Class RegisterKeyViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case TortenixViewModelEnums.ViewModeEnum.Lookup
+                        Case TortenixCoreEnums.ViewModeEnum.Lookup
 
                             ' VB's = treats Nothing and "" alike, so a missing or empty value
                             ' hides the field in Lookup view. Every other view mode shows it.
@@ -406,7 +406,7 @@ Partial Public Class RegisterKeyViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case TortenixViewModelEnums.ViewModeEnum.Lookup
+                        Case TortenixCoreEnums.ViewModeEnum.Lookup
 
                             If RegisterKeyChar = "" Then
                                 Return False
@@ -471,7 +471,7 @@ Partial Public Class RegisterKeyViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case TortenixViewModelEnums.ViewModeEnum.Lookup
+                        Case TortenixCoreEnums.ViewModeEnum.Lookup
 
                             If RegisterKeyDsc = "" Then
                                 Return False

@@ -92,7 +92,7 @@ Partial Public Class RemissionEvidenceViewModel
                     ' Only View mode hides an empty value. Every other mode shows the field
                     ' whether or not it has a value.
                     Select Case Me.ViewMode
-                        Case ListModifyItemBaseViewModel.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             ' In Visual Basic, comparing Nothing with "" gives True, so this hides
                             ' both a missing status and an empty one.
                             If Me.TuitionApplicant_Status = "" Then Return False
@@ -345,7 +345,7 @@ Partial Public Class RemissionEvidenceViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case ListModifyItemBaseViewModel.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             ' A nullable Guid is tested with Is Nothing, so any present value,
                             ' whatever it is, counts as filled.
                             If Me.TuitionApplicant_InterestSource Is Nothing Then Return False
@@ -399,7 +399,7 @@ Partial Public Class RemissionEvidenceViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case ListModifyItemBaseViewModel.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             ' An empty date hides the field in View mode. A present date is shown
                             ' even if its formatted text is empty.
                             If Me.TuitionApplicant_StartDate Is Nothing Then Return False
@@ -441,7 +441,7 @@ Partial Public Class RemissionEvidenceViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case ListModifyItemBaseViewModel.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             ' The "" comparison hides both Nothing and empty notes. Notes made
                             ' only of spaces are not "" and still show.
                             If Me.TuitionApplicant_Notes = "" Then Return False
@@ -483,7 +483,7 @@ Partial Public Class RemissionEvidenceViewModel
                     ' A Boolean always has a value, so there is nothing empty to hide. Both
                     ' ViewMode branches return True, and only custom code can hide this field.
                     Select Case Me.ViewMode
-                        Case ListModifyItemBaseViewModel.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             Return True
                         Case Else
                             Return True
@@ -520,7 +520,7 @@ Partial Public Class RemissionEvidenceViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case ListModifyItemBaseViewModel.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             If Me.TuitionApplicant_HireID Is Nothing Then Return False
                             Return True
                         Case Else
@@ -556,7 +556,7 @@ Partial Public Class RemissionEvidenceViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case ListModifyItemBaseViewModel.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             ' Same rule as Notes: Nothing or "" hides the field in View mode,
                             ' while whitespace does not.
                             If Me.TuitionApplicant_CurrentLevel = "" Then Return False
@@ -597,7 +597,7 @@ Partial Public Class RemissionEvidenceViewModel
                     ' Because Activity can never be Nothing, there is no empty test. The field is
                     ' always shown unless custom code hides it.
                     Select Case Me.ViewMode
-                        Case ListModifyItemBaseViewModel.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             Return True
                         Case Else
                             Return True
@@ -633,7 +633,7 @@ Partial Public Class RemissionEvidenceViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case ListModifyItemBaseViewModel.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             ' Hidden in View mode only when no teacher ID is present.
                             If Me.TuitionApplicant_TeacherID Is Nothing Then Return False
                             Return True
@@ -670,7 +670,7 @@ Partial Public Class RemissionEvidenceViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case ListModifyItemBaseViewModel.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             If Me.TuitionApplicant_Subject Is Nothing Then Return False
                             Return True
                         Case Else
@@ -708,7 +708,7 @@ Partial Public Class RemissionEvidenceViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case ListModifyItemBaseViewModel.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             If Me.TuitionApplicant_ActivityRate Is Nothing Then Return False
                             Return True
                         Case Else
@@ -745,7 +745,7 @@ Partial Public Class RemissionEvidenceViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case ListModifyItemBaseViewModel.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             ' Hidden in View mode when no bursary is set. Other modes show it
                             ' regardless.
                             If Me.TuitionApplicant_Bursary1 Is Nothing Then Return False

@@ -105,11 +105,11 @@ Partial Public Class RemissionViewModel
                     ' All three known modes show this field. An unknown mode also shows it,
                     ' whereas an unknown setting value above hides it.
                     Select Case Me.ViewMode
-                        Case RecordCardBase.ModeEnum.EditMode
+                        Case TortenixCoreEnums.ModeEnum.EditMode
                             Return True
-                        Case RecordCardBase.ModeEnum.ViewMode
+                        Case TortenixCoreEnums.ModeEnum.ViewMode
                             Return True
-                        Case RecordCardBase.ModeEnum.NewMode
+                        Case TortenixCoreEnums.ModeEnum.NewMode
                             Return True
                         Case Else
                             Debug.Print("Unknown view mode")
@@ -172,11 +172,11 @@ Partial Public Class RemissionViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case RecordCardBase.ModeEnum.EditMode
+                        Case TortenixCoreEnums.ModeEnum.EditMode
                             Return True
-                        Case RecordCardBase.ModeEnum.ViewMode
+                        Case TortenixCoreEnums.ModeEnum.ViewMode
                             Return True
-                        Case RecordCardBase.ModeEnum.NewMode
+                        Case TortenixCoreEnums.ModeEnum.NewMode
                             Return True
                         Case Else
                             Debug.Print("Unknown view mode")
@@ -244,11 +244,11 @@ Partial Public Class RemissionViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case RecordCardBase.ModeEnum.EditMode
+                        Case TortenixCoreEnums.ModeEnum.EditMode
                             Return True
-                        Case RecordCardBase.ModeEnum.ViewMode
+                        Case TortenixCoreEnums.ModeEnum.ViewMode
                             Return True
-                        Case RecordCardBase.ModeEnum.NewMode
+                        Case TortenixCoreEnums.ModeEnum.NewMode
                             Return True
                         Case Else
                             Debug.Print("Unknown view mode")
@@ -359,16 +359,16 @@ Partial Public Class RemissionViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case RecordCardBase.ModeEnum.EditMode
+                        Case TortenixCoreEnums.ModeEnum.EditMode
                             ' In edit mode an unset funding is hidden unless the user setting
                             ' says Show. Because the Funding setter raises Funding_Visible,
                             ' the field appears or disappears as soon as a value is set or
                             ' cleared.
                             If Me.Funding Is Nothing Then Return False
                             Return True
-                        Case RecordCardBase.ModeEnum.ViewMode
+                        Case TortenixCoreEnums.ModeEnum.ViewMode
                             Return True
-                        Case RecordCardBase.ModeEnum.NewMode
+                        Case TortenixCoreEnums.ModeEnum.NewMode
                             Return True
                         Case Else
                             Debug.Print("Unknown view mode")
@@ -432,11 +432,11 @@ Partial Public Class RemissionViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case RecordCardBase.ModeEnum.EditMode
+                        Case TortenixCoreEnums.ModeEnum.EditMode
                             Return True
-                        Case RecordCardBase.ModeEnum.ViewMode
+                        Case TortenixCoreEnums.ModeEnum.ViewMode
                             Return True
-                        Case RecordCardBase.ModeEnum.NewMode
+                        Case TortenixCoreEnums.ModeEnum.NewMode
                             Return True
                         Case Else
                             Debug.Print("Unknown view mode")
@@ -507,14 +507,14 @@ Partial Public Class RemissionViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case RecordCardBase.ModeEnum.EditMode
+                        Case TortenixCoreEnums.ModeEnum.EditMode
                             ' The VB = comparison treats Nothing as equal to "", so a missing
                             ' or empty description is hidden in edit mode either way.
                             If RemissionDsc = "" Then Return False
                             Return True
-                        Case RecordCardBase.ModeEnum.ViewMode
+                        Case TortenixCoreEnums.ModeEnum.ViewMode
                             Return True
-                        Case RecordCardBase.ModeEnum.NewMode
+                        Case TortenixCoreEnums.ModeEnum.NewMode
                             Return True
                         Case Else
                             Debug.Print("Unknown view mode")
@@ -585,14 +585,14 @@ Partial Public Class RemissionViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case RecordCardBase.ModeEnum.EditMode
+                        Case TortenixCoreEnums.ModeEnum.EditMode
                             ' As with RemissionDsc, Nothing and "" both count as empty here
                             ' and hide the field in edit mode.
                             If RemissionFullDsc = "" Then Return False
                             Return True
-                        Case RecordCardBase.ModeEnum.ViewMode
+                        Case TortenixCoreEnums.ModeEnum.ViewMode
                             Return True
-                        Case RecordCardBase.ModeEnum.NewMode
+                        Case TortenixCoreEnums.ModeEnum.NewMode
                             Return True
                         Case Else
                             Debug.Print("Unknown view mode")
@@ -694,14 +694,14 @@ Partial Public Class RemissionViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case RecordCardBase.ModeEnum.EditMode
+                        Case TortenixCoreEnums.ModeEnum.EditMode
                             ' An empty or missing type code hides the field in edit mode
                             ' unless the user setting forces Show.
                             If Me.RemissionType = "" Then Return False
                             Return True
-                        Case RecordCardBase.ModeEnum.ViewMode
+                        Case TortenixCoreEnums.ModeEnum.ViewMode
                             Return True
-                        Case RecordCardBase.ModeEnum.NewMode
+                        Case TortenixCoreEnums.ModeEnum.NewMode
                             Return True
                         Case Else
                             Debug.Print("Unknown view mode")
@@ -824,14 +824,14 @@ Partial Public Class RemissionViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case RecordCardBase.ModeEnum.EditMode
+                        Case TortenixCoreEnums.ModeEnum.EditMode
                             ' A value of exactly 0 is hidden in edit mode, so a zero remission
                             ' does not appear there unless the user setting forces Show.
                             If RemissionValue = 0 Then Return False
                             Return True
-                        Case RecordCardBase.ModeEnum.ViewMode
+                        Case TortenixCoreEnums.ModeEnum.ViewMode
                             Return True
-                        Case RecordCardBase.ModeEnum.NewMode
+                        Case TortenixCoreEnums.ModeEnum.NewMode
                             Return True
                         Case Else
                             Debug.Print("Unknown view mode")
@@ -893,11 +893,11 @@ Partial Public Class RemissionViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case RecordCardBase.ModeEnum.EditMode
+                        Case TortenixCoreEnums.ModeEnum.EditMode
                             Return True
-                        Case RecordCardBase.ModeEnum.ViewMode
+                        Case TortenixCoreEnums.ModeEnum.ViewMode
                             Return True
-                        Case RecordCardBase.ModeEnum.NewMode
+                        Case TortenixCoreEnums.ModeEnum.NewMode
                             Return True
                         Case Else
                             Debug.Print("Unknown view mode")

@@ -78,7 +78,7 @@ Public MustInherit Class ReportElement
             If (Not m_Name = value) Or (value = "*") Then
                 ' Generation and de-duplication only happen in Design mode. In any other mode the
                 ' value is stored exactly as given, duplicates included.
-                If (Report.ReportMode = InsightReportBase.eReportMode.Design) Then
+                If (Report.ReportMode = TortenixCoreEnums.ViewModeEnum.Design) Then
                     If (value = "") Or (value = "*") Then
                         Dim s As String = ""
 

@@ -90,7 +90,7 @@ Partial Public Class ReportDisciplineTechniqueViewModel
     ''' Gets or sets Archive
     ''' </summary>
 #Region "Archive Property"
-    <VSEditor(TableName:="tblReportDisciplineTechnique", TableColumnName:="Archive")>
+    <VSEditor("tblReportDisciplineTechnique", "Archive")>
     Public Property Archive As Boolean
         Get
             ' Order of sources: a design-time placeholder, then ItemModel, then the shared
@@ -203,7 +203,7 @@ Partial Public Class ReportDisciplineTechniqueViewModel
     ''' Gets or sets Position
     ''' </summary>
 #Region "Position Property"
-    <VSEditor(TableName:="tblReportDisciplineTechnique", TableColumnName:="Position")>
+    <VSEditor("tblReportDisciplineTechnique", "Position")>
     Public Property Position As Integer
         Get
             If Bootstrapper.IsDesignMode Then
@@ -303,7 +303,7 @@ Partial Public Class ReportDisciplineTechniqueViewModel
     ''' Gets or sets ReportDiscipline
     ''' </summary>
 #Region "ReportDiscipline Property"
-    <VSEditor(TableName:="tblReportDisciplineTechnique", TableColumnName:="ReportDiscipline")>
+    <VSEditor("tblReportDisciplineTechnique", "ReportDiscipline")>
     Public Property ReportDiscipline As System.Guid
         Get
             If Bootstrapper.IsDesignMode Then
@@ -404,7 +404,7 @@ Partial Public Class ReportDisciplineTechniqueViewModel
     ''' Gets or sets ReportDisciplineTechnique
     ''' </summary>
 #Region "ReportDisciplineTechnique Property"
-    <VSEditor(TableName:="tblReportDisciplineTechnique", TableColumnName:="ReportDisciplineTechnique")>
+    <VSEditor("tblReportDisciplineTechnique", "ReportDisciplineTechnique")>
     Public Property ReportDisciplineTechnique As System.Guid
         Get
             If Bootstrapper.IsDesignMode Then
@@ -504,7 +504,7 @@ Partial Public Class ReportDisciplineTechniqueViewModel
     ''' Gets or sets ReportTechnique
     ''' </summary>
 #Region "ReportTechnique Property"
-    <VSEditor(TableName:="tblReportDisciplineTechnique", TableColumnName:="ReportTechnique")>
+    <VSEditor("tblReportDisciplineTechnique", "ReportTechnique")>
     Public Property ReportTechnique As System.Guid
         Get
             If Bootstrapper.IsDesignMode Then
@@ -923,7 +923,7 @@ End Function
     ''' <summary>
     ''' TechniqueDsc
     ''' </summary>
-    <VSEditor(TableName:="tblReportTechnique", TableColumnName:="TechniqueDsc", MaxLength:=100)>
+    <VSEditor("tblReportTechnique", "TechniqueDsc", MaxLength:=100)>
     Public ReadOnly Property ReportTechnique_TechniqueDsc As String
         Get
 
@@ -981,7 +981,7 @@ End Function
     ''' <summary>
     ''' ReportTechniqueCategory
     ''' </summary>
-    <VSEditor(TableName:="tblReportTechnique", TableColumnName:="ReportTechniqueCategory")>
+    <VSEditor("tblReportTechnique", "ReportTechniqueCategory")>
     Public ReadOnly Property ReportTechnique_ReportTechniqueCategory As System.Guid
         Get
 
@@ -1082,7 +1082,7 @@ End Property
     ''' <summary>
     ''' CategoryDsc
     ''' </summary>
-    <VSEditor(TableName:="tblReportTechniqueCategory", TableColumnName:="CategoryDsc", MaxLength:=30)>
+    <VSEditor("tblReportTechniqueCategory", "CategoryDsc", MaxLength:=30)>
     Public ReadOnly Property ReportTechnique_CategoryDsc As String
         Get
 

@@ -214,7 +214,7 @@ Public Class ReportPeriodViewModel
                 Case CheckVisibilityEnum.Notspecified
                     ' Standard VisibleSet
                     Select Case Me.ViewMode
-                        Case ListModifyItemBaseViewModel.viewModelMode.View
+                        Case TortenixCoreEnums.ViewModelMode.View
                             ' Comparing a DateTime to Nothing tests for DateTime.MinValue.
                             ' That is also what the getter returns when neither a model nor a
                             ' lookup copy exists, so an unset date is hidden in View mode. A
@@ -225,8 +225,8 @@ Public Class ReportPeriodViewModel
                             Else
                                 Return True
                             End If
-                        Case ListModifyItemBaseViewModel.viewModelMode.Add,
-                             ListModifyItemBaseViewModel.viewModelMode.Modify
+                        Case TortenixCoreEnums.ViewModelMode.Add,
+                             TortenixCoreEnums.ViewModelMode.Modify
                             Return True
                     End Select
                 Case Else
@@ -307,14 +307,14 @@ Public Class ReportPeriodViewModel
                 Case CheckVisibilityEnum.Notspecified
                     ' Standard VisibleSet
                     Select Case Me.ViewMode
-                        Case ListModifyItemBaseViewModel.viewModelMode.View
+                        Case TortenixCoreEnums.ViewModelMode.View
                             If AttendanceToDate = Nothing Then
                                 Return False
                             Else
                                 Return True
                             End If
-                        Case ListModifyItemBaseViewModel.viewModelMode.Add,
-                             ListModifyItemBaseViewModel.viewModelMode.Modify
+                        Case TortenixCoreEnums.ViewModelMode.Add,
+                             TortenixCoreEnums.ViewModelMode.Modify
                             Return True
                     End Select
                 Case Else
@@ -395,14 +395,14 @@ Public Class ReportPeriodViewModel
                 Case CheckVisibilityEnum.Notspecified
                     ' Standard VisibleSet
                     Select Case Me.ViewMode
-                        Case ListModifyItemBaseViewModel.viewModelMode.View
+                        Case TortenixCoreEnums.ViewModelMode.View
                             If FromDate = Nothing Then
                                 Return False
                             Else
                                 Return True
                             End If
-                        Case ListModifyItemBaseViewModel.viewModelMode.Add,
-                             ListModifyItemBaseViewModel.viewModelMode.Modify
+                        Case TortenixCoreEnums.ViewModelMode.Add,
+                             TortenixCoreEnums.ViewModelMode.Modify
                             Return True
                     End Select
                 Case Else
@@ -694,7 +694,7 @@ Public Class ReportPeriodViewModel
                 Case CheckVisibilityEnum.Notspecified
                     ' Standard VisibleSet
                     Select Case Me.ViewMode
-                        Case ListModifyItemBaseViewModel.viewModelMode.View
+                        Case TortenixCoreEnums.ViewModelMode.View
                             ' VB string equality treats Nothing and "" as equal, so in View
                             ' mode the field is hidden both when the description is empty and
                             ' when it is null.
@@ -703,8 +703,8 @@ Public Class ReportPeriodViewModel
                             Else
                                 Return True
                             End If
-                        Case ListModifyItemBaseViewModel.viewModelMode.Add,
-                             ListModifyItemBaseViewModel.viewModelMode.Modify
+                        Case TortenixCoreEnums.ViewModelMode.Add,
+                             TortenixCoreEnums.ViewModelMode.Modify
                             Return True
                     End Select
                 Case Else
@@ -858,14 +858,14 @@ Public Class ReportPeriodViewModel
                 Case CheckVisibilityEnum.Notspecified
                     ' Standard VisibleSet
                     Select Case Me.ViewMode
-                        Case ListModifyItemBaseViewModel.viewModelMode.View
+                        Case TortenixCoreEnums.ViewModelMode.View
                             If ToDate = Nothing Then
                                 Return False
                             Else
                                 Return True
                             End If
-                        Case ListModifyItemBaseViewModel.viewModelMode.Add,
-                             ListModifyItemBaseViewModel.viewModelMode.Modify
+                        Case TortenixCoreEnums.ViewModelMode.Add,
+                             TortenixCoreEnums.ViewModelMode.Modify
                             Return True
                     End Select
                 Case Else

@@ -25,7 +25,7 @@ Partial Public Class ReportPupilViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' Only View mode depends on the content. Add, Edit and any other mode show the
                     ' field whether or not it holds a value.
-                    If Me.ViewMode = TortenixModelEnums.PageViewModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' In Visual Basic, = and <> treat a Nothing string as equal to "", so both
                         ' a null and an empty first name hide the field in View mode.
                         Return StudyMember_FirstName <> "" '&Model$
@@ -83,7 +83,7 @@ Partial Public Class ReportPupilViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = TortenixModelEnums.PageViewModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' A missing related contact gives Nothing, which compares equal to ""
                         ' here, so the field is hidden in View mode.
                         Return StudyMember_LastName <> "" '&Model$
@@ -141,13 +141,13 @@ Partial Public Class ReportPupilViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case TortenixModelEnums.PageViewModeEnum.Add
+                        Case TortenixCoreEnums.ViewModeEnum.Add
                             Return True
 
-                        Case TortenixModelEnums.PageViewModeEnum.Edit
+                        Case TortenixCoreEnums.ViewModeEnum.Edit
                             Return True
 
-                        Case TortenixModelEnums.PageViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             Return True
 
                     End Select
@@ -219,7 +219,7 @@ Partial Public Class ReportPupilViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = TortenixModelEnums.PageViewModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' Zero counts as empty. A TransValue of 0 is hidden in View mode, while
                         ' 0.01 is shown.
                         Return StudyMember_TransValue <> 0 '&Model$
@@ -289,7 +289,7 @@ Partial Public Class ReportPupilViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = TortenixModelEnums.PageViewModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' A PaidValue of exactly 0 is hidden in View mode, even though nothing is
                         ' owed on that basis alone.
                         Return StudyMember_PaidValue <> 0 '&Model$
@@ -366,7 +366,7 @@ Partial Public Class ReportPupilViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = TortenixModelEnums.PageViewModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' IsNot Nothing on a Date? tests only for a value, so any date at all,
                         ' however early, counts as present.
                         Return ReportTeacherID_DateStarted IsNot Nothing '&Model$
@@ -439,7 +439,7 @@ Partial Public Class ReportPupilViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = TortenixModelEnums.PageViewModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' An open record with no finish date is hidden in View mode unless an
                         ' override says Show.
                         Return ReportTeacherID_DateFinished IsNot Nothing '&Model$
@@ -490,7 +490,7 @@ Partial Public Class ReportPupilViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = TortenixModelEnums.PageViewModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' Nothing and "" are equal under <>, so a missing teacher and a blank
                         ' reference both hide the field in View mode.
                         Return ReportTeacherID_PayReference <> "" '&Model$
@@ -563,7 +563,7 @@ Partial Public Class ReportPupilViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = TortenixModelEnums.PageViewModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' Hidden in View mode only when no date is recorded, unless overridden.
                         Return ReportTeacherID_DOB IsNot Nothing '&Model$
                     Else
@@ -617,13 +617,13 @@ Partial Public Class ReportPupilViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case TortenixModelEnums.PageViewModeEnum.Add
+                        Case TortenixCoreEnums.ViewModeEnum.Add
                             Return True
 
-                        Case TortenixModelEnums.PageViewModeEnum.Edit
+                        Case TortenixCoreEnums.ViewModeEnum.Edit
                             Return True
 
-                        Case TortenixModelEnums.PageViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             Return True
 
                     End Select
@@ -673,7 +673,7 @@ Partial Public Class ReportPupilViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = TortenixModelEnums.PageViewModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' A null or empty number hides the field in View mode.
                         Return ReportTeacherID_DfEENo <> "" '&Model$
                     Else
@@ -723,7 +723,7 @@ Partial Public Class ReportPupilViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = TortenixModelEnums.PageViewModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' A null or empty travel base hides the field in View mode.
                         Return ReportTeacherID_TravelBase <> "" '&Model$
                     Else
@@ -774,7 +774,7 @@ Partial Public Class ReportPupilViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = TortenixModelEnums.PageViewModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' Only Nothing counts as absent here. Any Guid value is shown in View
                         ' mode.
                         Return ReportTeacherID_Area IsNot Nothing '&Model$
@@ -825,7 +825,7 @@ Partial Public Class ReportPupilViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = TortenixModelEnums.PageViewModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' Only a Nothing faculty hides the field in View mode.
                         Return ReportTeacherID_Faculty IsNot Nothing '&Model$
                     Else
@@ -875,7 +875,7 @@ Partial Public Class ReportPupilViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = TortenixModelEnums.PageViewModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' Only a Nothing line manager hides the field in View mode.
                         Return ReportTeacherID_LineManager IsNot Nothing '&Model$
                     Else
@@ -925,7 +925,7 @@ Partial Public Class ReportPupilViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = TortenixModelEnums.PageViewModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' Nothing and "" compare equal, so both hide the qualification text in
                         ' View mode.
                         Return ReportTeacherID_TeacherQualification <> "" '&Model$
@@ -976,7 +976,7 @@ Partial Public Class ReportPupilViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = TortenixModelEnums.PageViewModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' A null or empty bio hides the field in View mode. Whitespace-only text
                         ' counts as a value and is shown.
                         Return ReportTeacherID_BioText <> "" '&Model$
@@ -1031,13 +1031,13 @@ Partial Public Class ReportPupilViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case TortenixModelEnums.PageViewModeEnum.Add
+                        Case TortenixCoreEnums.ViewModeEnum.Add
                             Return True
 
-                        Case TortenixModelEnums.PageViewModeEnum.Edit
+                        Case TortenixCoreEnums.ViewModeEnum.Edit
                             Return True
 
-                        Case TortenixModelEnums.PageViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             Return True
 
                     End Select
@@ -1090,13 +1090,13 @@ Partial Public Class ReportPupilViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case TortenixModelEnums.PageViewModeEnum.Add
+                        Case TortenixCoreEnums.ViewModeEnum.Add
                             Return True
 
-                        Case TortenixModelEnums.PageViewModeEnum.Edit
+                        Case TortenixCoreEnums.ViewModeEnum.Edit
                             Return True
 
-                        Case TortenixModelEnums.PageViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             Return True
 
                     End Select

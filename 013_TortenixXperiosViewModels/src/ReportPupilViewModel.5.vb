@@ -45,16 +45,16 @@ Partial Public Class ReportPupilViewModel
 
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case XperiosEnums.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             ' A VB string compared with "" treats Nothing as empty, so the field
                             ' is also hidden when no contact is linked and the value comes back as
                             ' Nothing.
                             If (Me.ReportAuthorisedBy_AddressLine2 = "") Then Return False
 
-                        Case XperiosEnums.ViewModeEnum.Edit
+                        Case TortenixCoreEnums.ViewModeEnum.Edit
                             Return True
 
-                        Case XperiosEnums.ViewModeEnum.Create
+                        Case TortenixCoreEnums.ViewModeEnum.Create
                             Return True
 
                     End Select
@@ -103,14 +103,14 @@ Partial Public Class ReportPupilViewModel
 
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case XperiosEnums.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             ' Nothing and "" both hide the town in view mode.
                             If (Me.ReportAuthorisedBy_Town = "") Then Return False
 
-                        Case XperiosEnums.ViewModeEnum.Edit
+                        Case TortenixCoreEnums.ViewModeEnum.Edit
                             Return True
 
-                        Case XperiosEnums.ViewModeEnum.Create
+                        Case TortenixCoreEnums.ViewModeEnum.Create
                             Return True
 
                     End Select
@@ -155,14 +155,14 @@ Partial Public Class ReportPupilViewModel
 
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case XperiosEnums.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             ' Nothing and "" both hide the county in view mode.
                             If (Me.ReportAuthorisedBy_County = "") Then Return False
 
-                        Case XperiosEnums.ViewModeEnum.Edit
+                        Case TortenixCoreEnums.ViewModeEnum.Edit
                             Return True
 
-                        Case XperiosEnums.ViewModeEnum.Create
+                        Case TortenixCoreEnums.ViewModeEnum.Create
                             Return True
 
                     End Select
@@ -207,14 +207,14 @@ Partial Public Class ReportPupilViewModel
 
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case XperiosEnums.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             ' Nothing and "" both hide the post code in view mode.
                             If (Me.ReportAuthorisedBy_PostCode = "") Then Return False
 
-                        Case XperiosEnums.ViewModeEnum.Edit
+                        Case TortenixCoreEnums.ViewModeEnum.Edit
                             Return True
 
-                        Case XperiosEnums.ViewModeEnum.Create
+                        Case TortenixCoreEnums.ViewModeEnum.Create
                             Return True
 
                     End Select
@@ -259,14 +259,14 @@ Partial Public Class ReportPupilViewModel
 
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case XperiosEnums.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             ' Nothing and "" both hide the country code in view mode.
                             If (Me.ReportAuthorisedBy_CountryCode = "") Then Return False
 
-                        Case XperiosEnums.ViewModeEnum.Edit
+                        Case TortenixCoreEnums.ViewModeEnum.Edit
                             Return True
 
-                        Case XperiosEnums.ViewModeEnum.Create
+                        Case TortenixCoreEnums.ViewModeEnum.Create
                             Return True
 
                     End Select
@@ -325,15 +325,15 @@ Partial Public Class ReportPupilViewModel
 
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case XperiosEnums.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             ' For a Date, "= Nothing" compares with the default value, midnight on
                             ' 01-Jan-0001. So only that exact value hides the field in view mode.
                             If (Me.ReportAuthorisedBy_CreatedDate = Nothing) Then Return False
 
-                        Case XperiosEnums.ViewModeEnum.Edit
+                        Case TortenixCoreEnums.ViewModeEnum.Edit
                             Return True
 
-                        Case XperiosEnums.ViewModeEnum.Create
+                        Case TortenixCoreEnums.ViewModeEnum.Create
                             Return True
 
                     End Select
@@ -391,15 +391,15 @@ Partial Public Class ReportPupilViewModel
 
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case XperiosEnums.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             ' Here the nullable date is tested with "Is Nothing", so any stored
                             ' date, however early, keeps the field visible in view mode.
                             If (Me.ReportAuthorisedBy_ActiveToDate Is Nothing) Then Return False
 
-                        Case XperiosEnums.ViewModeEnum.Edit
+                        Case TortenixCoreEnums.ViewModeEnum.Edit
                             Return True
 
-                        Case XperiosEnums.ViewModeEnum.Create
+                        Case TortenixCoreEnums.ViewModeEnum.Create
                             Return True
 
                     End Select
@@ -430,35 +430,35 @@ Partial Public Class ReportPupilViewModel
                 ' Each enum member is cast to Integer so it can be matched against the stored
                 ' category code.
                 Select Case Me.ReportAuthorisedBy_ContactCategory
-                    Case CInt(TortenixCoreEnums.cnfgtblContactContactCategory.None)
+                    Case CInt(ContactModel.ContactCategoryEnum.None)
                         strFormatted = "None"
-                    Case CInt(TortenixCoreEnums.cnfgtblContactContactCategory.User)
+                    Case CInt(ContactModel.ContactCategoryEnum.User)
                         strFormatted = "User"
-                    Case CInt(TortenixCoreEnums.cnfgtblContactContactCategory.Debtor)
+                    Case CInt(ContactModel.ContactCategoryEnum.Debtor)
                         strFormatted = "Debtor"
-                    Case CInt(TortenixCoreEnums.cnfgtblContactContactCategory.Creditor)
+                    Case CInt(ContactModel.ContactCategoryEnum.Creditor)
                         strFormatted = "Crediror"
-                    Case CInt(TortenixCoreEnums.cnfgtblContactContactCategory.School)
+                    Case CInt(ContactModel.ContactCategoryEnum.School)
                         strFormatted = "School"
-                    Case CInt(TortenixCoreEnums.cnfgtblContactContactCategory.Centre)
+                    Case CInt(ContactModel.ContactCategoryEnum.Centre)
                         strFormatted = "Centre"
-                    Case CInt(TortenixCoreEnums.cnfgtblContactContactCategory.Teacher)
+                    Case CInt(ContactModel.ContactCategoryEnum.Teacher)
                         strFormatted = "Teacher"
-                    Case CInt(TortenixCoreEnums.cnfgtblContactContactCategory.Prospect)
+                    Case CInt(ContactModel.ContactCategoryEnum.Prospect)
                         strFormatted = "Prospect"
-                    Case CInt(TortenixCoreEnums.cnfgtblContactContactCategory.Booker)
+                    Case CInt(ContactModel.ContactCategoryEnum.Booker)
                         strFormatted = "Booker"
-                    Case CInt(TortenixCoreEnums.cnfgtblContactContactCategory.ParentGuardian)
+                    Case CInt(ContactModel.ContactCategoryEnum.ParentGuardian)
                         strFormatted = "ParentGuardian"
-                    Case CInt(TortenixCoreEnums.cnfgtblContactContactCategory.Pupil)
+                    Case CInt(ContactModel.ContactCategoryEnum.Pupil)
                         strFormatted = "Pupil"
-                    Case CInt(TortenixCoreEnums.cnfgtblContactContactCategory.XperiosUser)
+                    Case CInt(ContactModel.ContactCategoryEnum.XperiosUser)
                         strFormatted = "XperiosUser"
-                    Case CInt(TortenixCoreEnums.cnfgtblContactContactCategory.Repairer)
+                    Case CInt(ContactModel.ContactCategoryEnum.Repairer)
                         strFormatted = "Repairer"
-                    Case CInt(TortenixCoreEnums.cnfgtblContactContactCategory.XperiosTeacher)
+                    Case CInt(ContactModel.ContactCategoryEnum.XperiosTeacher)
                         strFormatted = "XperiosTeacher"
-                    Case CInt(TortenixCoreEnums.cnfgtblContactContactCategory.XperiosCustomer)
+                    Case CInt(ContactModel.ContactCategoryEnum.XperiosCustomer)
                         strFormatted = "XperiosCustomer"
                     ' A code outside the listed enum members formats as an empty string instead of
                     ' failing.
@@ -489,15 +489,15 @@ Partial Public Class ReportPupilViewModel
 
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case XperiosEnums.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             ' A stored category of 0 counts as empty and hides the field in view
                             ' mode.
                             If (Me.ReportAuthorisedBy_ContactCategory = 0) Then Return False
 
-                        Case XperiosEnums.ViewModeEnum.Edit
+                        Case TortenixCoreEnums.ViewModeEnum.Edit
                             Return True
 
-                        Case XperiosEnums.ViewModeEnum.Create
+                        Case TortenixCoreEnums.ViewModeEnum.Create
                             Return True
 
                     End Select
@@ -803,15 +803,15 @@ Partial Public Class ReportPupilViewModel
 
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case XperiosEnums.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             ' As with the other text fields, Nothing and "" both hide the notes in
                             ' view mode.
                             If (Me.ReportAuthorisedBy_Notes = "") Then Return False
 
-                        Case XperiosEnums.ViewModeEnum.Edit
+                        Case TortenixCoreEnums.ViewModeEnum.Edit
                             Return True
 
-                        Case XperiosEnums.ViewModeEnum.Create
+                        Case TortenixCoreEnums.ViewModeEnum.Create
                             Return True
 
                     End Select
@@ -857,14 +857,14 @@ Partial Public Class ReportPupilViewModel
 
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case XperiosEnums.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             ' Hidden in view mode only when the identifier is absent.
                             If (Me.ReportAuthorisedBy_ZendevioContactID Is Nothing) Then Return False
 
-                        Case XperiosEnums.ViewModeEnum.Edit
+                        Case TortenixCoreEnums.ViewModeEnum.Edit
                             Return True
 
-                        Case XperiosEnums.ViewModeEnum.Create
+                        Case TortenixCoreEnums.ViewModeEnum.Create
                             Return True
 
                     End Select
@@ -910,14 +910,14 @@ Partial Public Class ReportPupilViewModel
 
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case XperiosEnums.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             ' Hidden in view mode only when no business type is set.
                             If (Me.ReportAuthorisedBy_BusinessType Is Nothing) Then Return False
 
-                        Case XperiosEnums.ViewModeEnum.Edit
+                        Case TortenixCoreEnums.ViewModeEnum.Edit
                             Return True
 
-                        Case XperiosEnums.ViewModeEnum.Create
+                        Case TortenixCoreEnums.ViewModeEnum.Create
                             Return True
 
                     End Select
@@ -973,15 +973,15 @@ Partial Public Class ReportPupilViewModel
 
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case XperiosEnums.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             ' For a Single, "= Nothing" means 0, so a longitude of exactly 0 is
                             ' hidden in view mode.
                             If (Me.ReportAuthorisedBy_Longitude = Nothing) Then Return False
 
-                        Case XperiosEnums.ViewModeEnum.Edit
+                        Case TortenixCoreEnums.ViewModeEnum.Edit
                             Return True
 
-                        Case XperiosEnums.ViewModeEnum.Create
+                        Case TortenixCoreEnums.ViewModeEnum.Create
                             Return True
 
                     End Select

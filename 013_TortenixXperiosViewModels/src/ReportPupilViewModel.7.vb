@@ -46,7 +46,7 @@ Partial Public Class ReportPupilViewModel
         Get
             ' In design mode this returns a fixed sample value, so HasValue is True and the field
             ' is not hidden in List mode.
-            If XperiosSystem.Bootstrapper.IsDesignMode = True Then
+            If Bootstrapper.IsDesignMode = True Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             End If
             ' If no delegate record is loaded, ?. gives Nothing instead of throwing, so the debtor
@@ -93,7 +93,7 @@ Partial Public Class ReportPupilViewModel
     <VSEditor("tblEventDelegate", "Booker")>
     Public ReadOnly Property EventDelegate_Booker As Guid?
         Get
-            If XperiosSystem.Bootstrapper.IsDesignMode = True Then
+            If Bootstrapper.IsDesignMode = True Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             End If
             Return Me.EventDelegate_EventDelegateLK?.Booker
@@ -140,7 +140,7 @@ Partial Public Class ReportPupilViewModel
     <VSEditor("tblEventDelegate", "Status", MaxLength:=1)>
     Public ReadOnly Property EventDelegate_Status As String
         Get
-            If XperiosSystem.Bootstrapper.IsDesignMode = True Then
+            If Bootstrapper.IsDesignMode = True Then
                 ' The design sample "A" maps to "Active", so designers see real status text.
                 Return "A"
             End If
@@ -407,7 +407,7 @@ Partial Public Class ReportPupilViewModel
     <VSEditor("tblEventDelegate", "StartDate")>
     Public ReadOnly Property EventDelegate_StartDate As Date?
         Get
-            If XperiosSystem.Bootstrapper.IsDesignMode = True Then
+            If Bootstrapper.IsDesignMode = True Then
                 Return CDate("01-Jan-2000")
             End If
             ' No delegate record gives Nothing here, which keeps HasValue False.
@@ -472,7 +472,7 @@ Partial Public Class ReportPupilViewModel
     <VSEditor("tblEventDelegate", "FinishDate")>
     Public ReadOnly Property EventDelegate_FinishDate As Date?
         Get
-            If XperiosSystem.Bootstrapper.IsDesignMode = True Then
+            If Bootstrapper.IsDesignMode = True Then
                 Return CDate("01-Jan-2000")
             End If
             Return Me.EventDelegate_EventDelegateLK?.FinishDate
@@ -533,7 +533,7 @@ Partial Public Class ReportPupilViewModel
     <VSEditor("tblEventDelegate", "LeaveRequestDate")>
     Public ReadOnly Property EventDelegate_LeaveRequestDate As Date?
         Get
-            If XperiosSystem.Bootstrapper.IsDesignMode = True Then
+            If Bootstrapper.IsDesignMode = True Then
                 Return CDate("01-Jan-2000")
             End If
             Return Me.EventDelegate_EventDelegateLK?.LeaveRequestDate
@@ -596,7 +596,7 @@ Partial Public Class ReportPupilViewModel
     <VSEditor("tblEventDelegate", "LeaveRequestInfo", MaxLength:=1000)>
     Public ReadOnly Property EventDelegate_LeaveRequestInfo As String
         Get
-            If XperiosSystem.Bootstrapper.IsDesignMode = True Then
+            If Bootstrapper.IsDesignMode = True Then
                 Return "(LeaveRequestInfo Value)"
             End If
             Return Me.EventDelegate_EventDelegateLK?.LeaveRequestInfo
@@ -640,7 +640,7 @@ Partial Public Class ReportPupilViewModel
     <VSEditor("tblEventDelegate", "LeaveReasonInfo", MaxLength:=1000)>
     Public ReadOnly Property EventDelegate_LeaveReasonInfo As String
         Get
-            If XperiosSystem.Bootstrapper.IsDesignMode = True Then
+            If Bootstrapper.IsDesignMode = True Then
                 Return "(LeaveReasonInfo Value)"
             End If
             Return Me.EventDelegate_EventDelegateLK?.LeaveReasonInfo
@@ -684,7 +684,7 @@ Partial Public Class ReportPupilViewModel
     <VSEditor("tblEventDelegate", "LeaveReason")>
     Public ReadOnly Property EventDelegate_LeaveReason As Guid?
         Get
-            If XperiosSystem.Bootstrapper.IsDesignMode = True Then
+            If Bootstrapper.IsDesignMode = True Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             End If
             Return Me.EventDelegate_EventDelegateLK?.LeaveReason
@@ -730,7 +730,7 @@ Partial Public Class ReportPupilViewModel
     <VSEditor("tblEventDelegate", "ApplicationDateTime")>
     Public ReadOnly Property EventDelegate_ApplicationDateTime As Date
         Get
-            If XperiosSystem.Bootstrapper.IsDesignMode = True Then
+            If Bootstrapper.IsDesignMode = True Then
                 Return CDate("01-Jan-2000")
             End If
             ' If no record is loaded, ?. gives Nothing. Converting that to a plain Date yields the
@@ -796,7 +796,7 @@ Partial Public Class ReportPupilViewModel
     <VSEditor("tblEventDelegate", "ApplicationRef", MaxLength:=20)>
     Public ReadOnly Property EventDelegate_ApplicationRef As String
         Get
-            If XperiosSystem.Bootstrapper.IsDesignMode = True Then
+            If Bootstrapper.IsDesignMode = True Then
                 Return "(ApplicationRef Value)"
             End If
             Return Me.EventDelegate_EventDelegateLK?.ApplicationRef
@@ -840,7 +840,7 @@ Partial Public Class ReportPupilViewModel
     <VSEditor("tblEventDelegate", "DiscountCodeID")>
     Public ReadOnly Property EventDelegate_DiscountCodeID As Guid?
         Get
-            If XperiosSystem.Bootstrapper.IsDesignMode = True Then
+            If Bootstrapper.IsDesignMode = True Then
                 Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             End If
             ' If no delegate record is loaded, this reads as Nothing.

@@ -42,7 +42,7 @@ Partial Public Class ReportPupilViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case EditFormViewModel.EditViewModeEnum.View
+                        Case TortenixCoreEnums.EditViewModeEnum.View
                             ' In View mode a zero count hides the field, but a negative count
                             ' still shows it.
                             If EventDelegate_DelegateType2Qty = 0 Then Return False
@@ -85,7 +85,7 @@ Partial Public Class ReportPupilViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case EditFormViewModel.EditViewModeEnum.View
+                        Case TortenixCoreEnums.EditViewModeEnum.View
                             If EventDelegate_DelegateType3Qty = 0 Then Return False
                     End Select
                     Return True
@@ -122,7 +122,7 @@ Partial Public Class ReportPupilViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case EditFormViewModel.EditViewModeEnum.View
+                        Case TortenixCoreEnums.EditViewModeEnum.View
                             If EventDelegate_DelegateType4Qty = 0 Then Return False
                     End Select
                     Return True
@@ -163,7 +163,7 @@ Partial Public Class ReportPupilViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case EditFormViewModel.EditViewModeEnum.View
+                        Case TortenixCoreEnums.EditViewModeEnum.View
                             ' Any Guid that has a value keeps the field visible. The value itself
                             ' is not checked.
                             If EventDelegate_Remission Is Nothing Then Return False
@@ -202,7 +202,7 @@ Partial Public Class ReportPupilViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case EditFormViewModel.EditViewModeEnum.View
+                        Case TortenixCoreEnums.EditViewModeEnum.View
                             If EventDelegate_Subsidy Is Nothing Then Return False
                     End Select
                     Return True
@@ -239,7 +239,7 @@ Partial Public Class ReportPupilViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case EditFormViewModel.EditViewModeEnum.View
+                        Case TortenixCoreEnums.EditViewModeEnum.View
                             ' VB's = treats Nothing as equal to an empty string. A null column, or
                             ' a missing lookup record via ?., therefore hides the field just as an
                             ' empty string does.
@@ -295,7 +295,7 @@ Partial Public Class ReportPupilViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case EditFormViewModel.EditViewModeEnum.View
+                        Case TortenixCoreEnums.EditViewModeEnum.View
                             ' In View mode only an exact zero discount hides the field. A negative
                             ' amount still shows.
                             If EventDelegate_Discount = 0 Then Return False
@@ -334,7 +334,7 @@ Partial Public Class ReportPupilViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case EditFormViewModel.EditViewModeEnum.View
+                        Case TortenixCoreEnums.EditViewModeEnum.View
                             ' Nothing and an empty string both hide this field in View mode, as
                             ' for DiscountDsc.
                             If EventDelegate_Narrative = "" Then Return False
@@ -373,7 +373,7 @@ Partial Public Class ReportPupilViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case EditFormViewModel.EditViewModeEnum.View
+                        Case TortenixCoreEnums.EditViewModeEnum.View
                             ' Nothing and an empty string both hide this field in View mode, even
                             ' though the column allows up to 10000 characters.
                             If EventDelegate_Reason = "" Then Return False
@@ -412,7 +412,7 @@ Partial Public Class ReportPupilViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case EditFormViewModel.EditViewModeEnum.View
+                        Case TortenixCoreEnums.EditViewModeEnum.View
                             If EventDelegate_Experience = "" Then Return False
                     End Select
                     Return True
@@ -487,7 +487,7 @@ Partial Public Class ReportPupilViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case EditFormViewModel.EditViewModeEnum.View
+                        Case TortenixCoreEnums.EditViewModeEnum.View
                             If EventDelegate_EventDsc = "" Then Return False
                     End Select
                     Return True
@@ -601,7 +601,7 @@ Partial Public Class ReportPupilViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case EditFormViewModel.EditViewModeEnum.View
+                        Case TortenixCoreEnums.EditViewModeEnum.View
                             If EventDelegate_ServiceTypeDsc = "" Then Return False
                     End Select
                     Return True
@@ -675,7 +675,7 @@ Partial Public Class ReportPupilViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case EditFormViewModel.EditViewModeEnum.View
+                        Case TortenixCoreEnums.EditViewModeEnum.View
                             If EventDelegate_FirstName = "" Then Return False
                     End Select
                     Return True
@@ -712,7 +712,7 @@ Partial Public Class ReportPupilViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case EditFormViewModel.EditViewModeEnum.View
+                        Case TortenixCoreEnums.EditViewModeEnum.View
                             If EventDelegate_LastName = "" Then Return False
                     End Select
                     Return True
@@ -801,7 +801,7 @@ Partial Public Class ReportPupilViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case EditFormViewModel.EditViewModeEnum.View
+                        Case TortenixCoreEnums.EditViewModeEnum.View
                             ' When TransValue is Nothing, the comparison with 0 yields Nothing,
                             ' and If treats that as False. A null amount therefore stays visible
                             ' in View mode, and only an exact zero hides it.

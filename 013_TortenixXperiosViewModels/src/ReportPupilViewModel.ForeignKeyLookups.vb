@@ -102,4 +102,68 @@ Partial Public Class ReportPupilViewModel
         End Set
     End Property
 
+    Public Property StudyMember_StudyMemberLK As LKStudyMemberViewModel
+        Get
+            Return m_StudyMember_StudyMemberLK
+        End Get
+        Set(value As LKStudyMemberViewModel)
+            ' Setting Nothing clears the cached entry and leaves StudyMember as it is.
+            m_StudyMember_StudyMemberLK = value
+            If m_StudyMember_StudyMemberLK IsNot Nothing AndAlso (StudyMember Is Nothing OrElse StudyMember <> m_StudyMember_StudyMemberLK.ID) Then
+                StudyMember = m_StudyMember_StudyMemberLK.ID
+                If Attached Then
+                    ParentCollection.Modified = True
+                Else
+                    Modified = True
+                End If
+            End If
+        End Set
+    End Property
+
+    Public Property TuitionApplicant_TuitionApplicantLK As LKTuitionApplicantViewModel
+        Get
+            Return m_TuitionApplicant_TuitionApplicantLK
+        End Get
+        Set(value As LKTuitionApplicantViewModel)
+            ' Setting Nothing clears the cached entry and leaves TuitionApplicant as it is.
+            m_TuitionApplicant_TuitionApplicantLK = value
+            If m_TuitionApplicant_TuitionApplicantLK IsNot Nothing AndAlso (TuitionApplicant Is Nothing OrElse TuitionApplicant <> m_TuitionApplicant_TuitionApplicantLK.ID) Then
+                TuitionApplicant = m_TuitionApplicant_TuitionApplicantLK.ID
+                If Attached Then
+                    ParentCollection.Modified = True
+                Else
+                    Modified = True
+                End If
+            End If
+        End Set
+    End Property
+
+    Public Property ReportTeacherID_TeacherLK As LKTeacherViewModel
+        Get
+            If TeacherLK Is Nothing Then Return Nothing
+            ' The cached entry is kept while its ID equals ReportTeacherID; otherwise the list is searched again.
+            If m_ReportTeacherID_TeacherLK Is Nothing OrElse m_ReportTeacherID_TeacherLK.ID <> ReportTeacherID Then
+                For Each lookupItem As LKTeacherViewModel In TeacherLK
+                    If lookupItem.ID = ReportTeacherID Then
+                        m_ReportTeacherID_TeacherLK = lookupItem
+                        Exit For
+                    End If
+                Next
+            End If
+            Return m_ReportTeacherID_TeacherLK
+        End Get
+        Set(value As LKTeacherViewModel)
+            ' Setting Nothing clears the cached entry and leaves ReportTeacherID as it is.
+            m_ReportTeacherID_TeacherLK = value
+            If m_ReportTeacherID_TeacherLK IsNot Nothing AndAlso ReportTeacherID <> m_ReportTeacherID_TeacherLK.ID Then
+                ReportTeacherID = m_ReportTeacherID_TeacherLK.ID
+                If Attached Then
+                    ParentCollection.Modified = True
+                Else
+                    Modified = True
+                End If
+            End If
+        End Set
+    End Property
+
 End Class

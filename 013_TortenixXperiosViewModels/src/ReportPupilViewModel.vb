@@ -812,6 +812,225 @@ Partial Public Class ReportPupilViewModel
         End Get
     End Property
 
+
+    <vsEditor("tblReportPupil", "ReportPupil")>
+    Public Property ReportPupil As Guid
+        Get
+            If Bootstrapper.IsDesignMode Then Return New Guid("00000000-0000-0000-0000-000000000000")
+            If ItemModel IsNot Nothing Then
+                Return ItemModel.ReportPupil
+            ElseIf LKReportPupilViewModel IsNot Nothing Then
+                Return LKReportPupilViewModel.GetValue(Of Guid)(NameOf(ReportPupil))
+            Else
+                Return Nothing
+            End If
+        End Get
+        Set(ByVal value As Guid)
+            If ItemModel IsNot Nothing Then
+                Dim curVal As Guid = ItemModel.ReportPupil
+                If ChangePropertyValue(ItemModel.ReportPupil, value, NameOf(ReportPupil)) Then
+                    RaisePropertyChanged(NameOf(ReportPupil))
+                End If
+                ItemModel.MarkAsModified()
+                If Attached Then ParentCollection.Modified = True
+                Modified = True
+                PropertyModified(Of Guid)(NameOf(ReportPupil), curVal, True)
+            End If
+        End Set
+    End Property
+
+    <vsEditor("tblReportPupil", "SourceType")>
+    Public Property SourceType As Integer?
+        Get
+            If Bootstrapper.IsDesignMode Then Return 1
+            If ItemModel IsNot Nothing Then
+                Return ItemModel.SourceType
+            ElseIf LKReportPupilViewModel IsNot Nothing Then
+                Return LKReportPupilViewModel.GetValue(Of Integer)(NameOf(SourceType))
+            Else
+                Return Nothing
+            End If
+        End Get
+        Set(ByVal value As Integer?)
+            If ItemModel IsNot Nothing Then
+                Dim curVal As Integer? = ItemModel.SourceType
+                If ChangePropertyValue(ItemModel.SourceType, value.GetValueOrDefault(), NameOf(SourceType)) Then
+                    RaisePropertyChanged(NameOf(SourceType))
+                End If
+                ItemModel.MarkAsModified()
+                If Attached Then ParentCollection.Modified = True
+                Modified = True
+                PropertyModified(Of Integer?)(NameOf(SourceType), curVal, True)
+            End If
+        End Set
+    End Property
+
+    <vsEditor("tblReportPupil", "SourceID")>
+    Public Property SourceID As Guid
+        Get
+            If Bootstrapper.IsDesignMode Then Return New Guid("00000000-0000-0000-0000-000000000000")
+            If ItemModel IsNot Nothing Then
+                Return ItemModel.SourceID
+            ElseIf LKReportPupilViewModel IsNot Nothing Then
+                Return LKReportPupilViewModel.GetValue(Of Guid)(NameOf(SourceID))
+            Else
+                Return Nothing
+            End If
+        End Get
+        Set(ByVal value As Guid)
+            If ItemModel IsNot Nothing Then
+                Dim curVal As Guid = ItemModel.SourceID
+                If ChangePropertyValue(ItemModel.SourceID, value, NameOf(SourceID)) Then
+                    RaisePropertyChanged(NameOf(SourceID))
+                End If
+                ItemModel.MarkAsModified()
+                If Attached Then ParentCollection.Modified = True
+                Modified = True
+                PropertyModified(Of Guid)(NameOf(SourceID), curVal, True)
+            End If
+        End Set
+    End Property
+
+    <vsEditor("tblReportPupil", "ReportTeacherComment")>
+    Public Property ReportTeacherComment As String
+        Get
+            If Bootstrapper.IsDesignMode Then Return "(ReportTeacherComment Value)"
+            If ItemModel IsNot Nothing Then
+                Return ItemModel.ReportTeacherComment
+            ElseIf LKReportPupilViewModel IsNot Nothing Then
+                Return LKReportPupilViewModel.GetValue(Of String)(NameOf(ReportTeacherComment))
+            Else
+                Return Nothing
+            End If
+        End Get
+        Set(ByVal value As String)
+            If ItemModel IsNot Nothing Then
+                Dim curVal As String = ItemModel.ReportTeacherComment
+                If ChangePropertyValue(ItemModel.ReportTeacherComment, value, NameOf(ReportTeacherComment)) Then
+                    RaisePropertyChanged(NameOf(ReportTeacherComment))
+                End If
+                ItemModel.MarkAsModified()
+                If Attached Then ParentCollection.Modified = True
+                Modified = True
+                PropertyModified(Of String)(NameOf(ReportTeacherComment), curVal, True)
+            End If
+        End Set
+    End Property
+
+    <vsEditor("tblReportPupil", "ReportStatus")>
+    Public Property ReportStatus As String
+        Get
+            If Bootstrapper.IsDesignMode Then Return "(ReportStatus Value)"
+            If ItemModel IsNot Nothing Then
+                Return ItemModel.ReportStatus
+            ElseIf LKReportPupilViewModel IsNot Nothing Then
+                Return LKReportPupilViewModel.GetValue(Of String)(NameOf(ReportStatus))
+            Else
+                Return Nothing
+            End If
+        End Get
+        Set(ByVal value As String)
+            If ItemModel IsNot Nothing Then
+                Dim curVal As String = ItemModel.ReportStatus
+                If ChangePropertyValue(ItemModel.ReportStatus, value, NameOf(ReportStatus)) Then
+                    RaisePropertyChanged(NameOf(ReportStatus))
+                End If
+                ItemModel.MarkAsModified()
+                If Attached Then ParentCollection.Modified = True
+                Modified = True
+                PropertyModified(Of String)(NameOf(ReportStatus), curVal, True)
+            End If
+        End Set
+    End Property
+
+    <vsEditor("tblReportPupil", "ReportTeacherID")>
+    Public Property ReportTeacherID As Guid
+        Get
+            If Bootstrapper.IsDesignMode Then Return New Guid("00000000-0000-0000-0000-000000000000")
+            If ItemModel IsNot Nothing Then
+                Return ItemModel.ReportTeacherID
+            ElseIf LKReportPupilViewModel IsNot Nothing Then
+                Return LKReportPupilViewModel.GetValue(Of Guid)(NameOf(ReportTeacherID))
+            Else
+                Return Nothing
+            End If
+        End Get
+        Set(ByVal value As Guid)
+            If ItemModel IsNot Nothing Then
+                Dim curVal As Guid = ItemModel.ReportTeacherID
+                If ChangePropertyValue(ItemModel.ReportTeacherID, value, NameOf(ReportTeacherID)) Then
+                    RaisePropertyChanged(NameOf(ReportTeacherID))
+                    RaisePropertyChanged("ReportTeacherID_TeacherLK")
+                End If
+                ItemModel.MarkAsModified()
+                If Attached Then ParentCollection.Modified = True
+                Modified = True
+                PropertyModified(Of Guid)(NameOf(ReportTeacherID), curVal, True)
+            End If
+        End Set
+    End Property
+
+    <vsEditor("tblReportPupil", "TuitionApplicant")>
+    Public Property TuitionApplicant As Guid?
+        Get
+            If Bootstrapper.IsDesignMode Then Return New Guid("00000000-0000-0000-0000-000000000000")
+            If ItemModel IsNot Nothing Then
+                Return ItemModel.TuitionApplicant
+            ElseIf LKReportPupilViewModel IsNot Nothing Then
+                Return LKReportPupilViewModel.GetValue(Of Guid?)(NameOf(TuitionApplicant))
+            Else
+                Return Nothing
+            End If
+        End Get
+        Set(ByVal value As Guid?)
+            If ItemModel IsNot Nothing Then
+                Dim curVal As Guid? = ItemModel.TuitionApplicant
+                If ChangePropertyValue(ItemModel.TuitionApplicant, value, NameOf(TuitionApplicant)) Then
+                    RaisePropertyChanged(NameOf(TuitionApplicant))
+                    RaisePropertyChanged("TuitionApplicant_TuitionApplicantLK")
+                End If
+                ItemModel.MarkAsModified()
+                If Attached Then ParentCollection.Modified = True
+                Modified = True
+                PropertyModified(Of Guid?)(NameOf(TuitionApplicant), curVal, True)
+            End If
+        End Set
+    End Property
+
+    <vsEditor("tblReportPupil", "StudyMember")>
+    Public Property StudyMember As Guid?
+        Get
+            If Bootstrapper.IsDesignMode Then Return New Guid("00000000-0000-0000-0000-000000000000")
+            If ItemModel IsNot Nothing Then
+                Return ItemModel.StudyMember
+            ElseIf LKReportPupilViewModel IsNot Nothing Then
+                Return LKReportPupilViewModel.GetValue(Of Guid?)(NameOf(StudyMember))
+            Else
+                Return Nothing
+            End If
+        End Get
+        Set(ByVal value As Guid?)
+            If ItemModel IsNot Nothing Then
+                Dim curVal As Guid? = ItemModel.StudyMember
+                If ChangePropertyValue(ItemModel.StudyMember, value, NameOf(StudyMember)) Then
+                    RaisePropertyChanged(NameOf(StudyMember))
+                    RaisePropertyChanged("StudyMember_StudyMemberLK")
+                End If
+                ItemModel.MarkAsModified()
+                If Attached Then ParentCollection.Modified = True
+                Modified = True
+                PropertyModified(Of Guid?)(NameOf(StudyMember), curVal, True)
+            End If
+        End Set
+    End Property
+
+    Public ReadOnly Property LKReportPupilViewModel As LKReportPupilViewModel
+        Get
+            ' A narrowing conversion from the base lookup type: LKViewModel is an LKReportPupilViewModel or Nothing.
+            Return LKViewModel
+        End Get
+    End Property
+
 #End Region
 
 #Region "general sub functions - contacts, lists etc"

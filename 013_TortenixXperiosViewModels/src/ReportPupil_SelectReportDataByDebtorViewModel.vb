@@ -36,7 +36,7 @@ Partial Public Class ReportPupil_SelectReportDataByDebtorViewModel
 #Region "Mapped Model Properties"
 
     ''' <summary>Define the Activity Plan Dsc property</summary>
-    <VSEditor(MapToID:="tblActivityPlan", MaxLength:=100)>
+    <VSEditor("tblActivityPlan", "", MaxLength:=100)>
     Public Property ActivityPlanDsc As String
         Get
             If Bootstrapper.IsDesignMode = True Then
@@ -156,7 +156,7 @@ Partial Public Class ReportPupil_SelectReportDataByDebtorViewModel
     End Property
     
     ''' <summary>Define the Attended Sessions Count property</summary>
-    <VSEditor(MapToID:="", MapToProperty:="AttendedSessionsCount")>
+    <VSEditor("", "AttendedSessionsCount")>
     Public Property AttendedSessionsCount As System.Nullable(Of Integer)
         Get
             
@@ -288,7 +288,7 @@ Partial Public Class ReportPupil_SelectReportDataByDebtorViewModel
     End Property
     
     ''' <summary>Define the End Assessment Code property</summary>
-    <VSEditor(MaxLength:=10)>
+    <VSEditor("", "", MaxLength:=10)>
     Public Property EndAssessmentCode As String
         Get
             If Bootstrapper.IsDesignMode = True Then
@@ -411,7 +411,7 @@ Partial Public Class ReportPupil_SelectReportDataByDebtorViewModel
     End Property
     
     ''' <summary>Define the End Assessment Code Date property</summary>
-    <VSEditor(MapToProperty:="EndAssessmentCodeDate")>
+    <VSEditor("", "EndAssessmentCodeDate")>
     Public Property EndAssessmentCodeDate As System.Nullable(Of Date)
         Get
             
@@ -544,7 +544,7 @@ Partial Public Class ReportPupil_SelectReportDataByDebtorViewModel
     End Property
     
     ''' <summary>Define the First Name property</summary>
-    <VSEditor(MaxLength:=30)>
+    <VSEditor("", "", MaxLength:=30)>
     Public Property FirstName As String
         Get
             If Bootstrapper.IsDesignMode = True Then
@@ -638,7 +638,7 @@ Partial Public Class ReportPupil_SelectReportDataByDebtorViewModel
     End Property
     
     ''' <summary>Define the Last Name property</summary>
-    <VSEditor(MaxLength:=30)>
+    <VSEditor("", "", MaxLength:=30)>
     Public Property LastName As String
         Get
             If Bootstrapper.IsDesignMode = True Then
@@ -732,7 +732,7 @@ Partial Public Class ReportPupil_SelectReportDataByDebtorViewModel
     End Property
     
     ''' <summary>Define the Report Authorised By property</summary>
-    <VSEditor(MapToID:="tblReportPupil")>
+    <VSEditor("tblReportPupil", "")>
     Public Property ReportAuthorisedBy As System.Nullable(Of Guid)
         Get
             
@@ -858,7 +858,7 @@ Partial Public Class ReportPupil_SelectReportDataByDebtorViewModel
     End Property
     
     ''' <summary>Define the Report Manager Comment property</summary>
-    <VSEditor(MapToID:="tblReportPupil", MaxLength:=4000)>
+    <VSEditor("tblReportPupil", "", MaxLength:=4000)>
     Public Property ReportManagerComment As String
         Get
             If Bootstrapper.IsDesignMode = True Then
@@ -952,7 +952,7 @@ Partial Public Class ReportPupil_SelectReportDataByDebtorViewModel
     End Property
     
     ''' <summary>Define the Report Pupil property</summary>
-    <VSEditor(MapToID:="tblReportPupil")>
+    <VSEditor("tblReportPupil", "")>
     Public Property ReportPupil As Guid
         Get
             If Bootstrapper.IsDesignMode = True Then
@@ -1051,7 +1051,7 @@ Partial Public Class ReportPupil_SelectReportDataByDebtorViewModel
     End Property
     
     ''' <summary>Define the Report Status property</summary>
-    <VSEditor(MapToID:="tblReportPupil", MaxLength:=1)>
+    <VSEditor("tblReportPupil", "", MaxLength:=1)>
     Public Property ReportStatus As String
         Get
             If Bootstrapper.IsDesignMode = True Then
@@ -1145,7 +1145,7 @@ Partial Public Class ReportPupil_SelectReportDataByDebtorViewModel
     End Property
     
     ''' <summary>Define the Report Teacher Comment property</summary>
-    <VSEditor(MapToID:="tblReportPupil", MaxLength:=4000)>
+    <VSEditor("tblReportPupil", "", MaxLength:=4000)>
     Public Property ReportTeacherComment As String
         Get
             If Bootstrapper.IsDesignMode = True Then
@@ -1239,7 +1239,7 @@ Partial Public Class ReportPupil_SelectReportDataByDebtorViewModel
     End Property
     
     ''' <summary>Define the Source Type property</summary>
-    <VSEditor(MapToID:="tblReportPupil")>
+    <VSEditor("tblReportPupil", "")>
     Public Property SourceType As Integer
         Get
             If Bootstrapper.IsDesignMode = True Then
@@ -1337,7 +1337,7 @@ Partial Public Class ReportPupil_SelectReportDataByDebtorViewModel
     End Property
     
     ''' <summary>Define the Start Assessment Code property</summary>
-    <VSEditor(MaxLength:=10)>
+    <VSEditor("", "", MaxLength:=10)>
     Public Property StartAssessmentCode As String
         Get
             If Bootstrapper.IsDesignMode = True Then
@@ -1459,7 +1459,7 @@ Partial Public Class ReportPupil_SelectReportDataByDebtorViewModel
     End Property
     
     ''' <summary>Define the Start Assessment Code Date property</summary>
-    <VSEditor(MapToProperty:="StartAssessmentCodeDate")>
+    <VSEditor("", "StartAssessmentCodeDate")>
     Public Property StartAssessmentCodeDate As System.Nullable(Of Date)
         Get
             
@@ -1586,7 +1586,7 @@ Partial Public Class ReportPupil_SelectReportDataByDebtorViewModel
     End Property
     
     ''' <summary>Define the Teacher First Name property</summary>
-    <VSEditor(MaxLength:=30)>
+    <VSEditor("", "", MaxLength:=30)>
     Public Property TeacherFirstName As String
         Get
             If Bootstrapper.IsDesignMode = True Then
@@ -1680,7 +1680,7 @@ Partial Public Class ReportPupil_SelectReportDataByDebtorViewModel
     End Property
     
     ''' <summary>Define the Teacher Last Name property</summary>
-    <VSEditor(MaxLength:=30)>
+    <VSEditor("", "", MaxLength:=30)>
     Public Property TeacherLastName As String
         Get
             If Bootstrapper.IsDesignMode = True Then
@@ -1774,7 +1774,7 @@ Partial Public Class ReportPupil_SelectReportDataByDebtorViewModel
     End Property
     
     ''' <summary>Define the Total Sessions Count property</summary>
-    <VSEditor(MapToID:="", MapToProperty:="TotalSessionsCount")>
+    <VSEditor("", "TotalSessionsCount")>
     Public Property TotalSessionsCount As System.Nullable(Of Integer)
         Get
             
@@ -1902,7 +1902,7 @@ Partial Public Class ReportPupil_SelectReportDataByDebtorViewModel
     End Property
     
     ''' <summary>Define the Venue Name property</summary>
-    <VSEditor(MapToID:="tblContact", MaxLength:=100)>
+    <VSEditor("tblContact", "", MaxLength:=100)>
     Public Property VenueName As String
         Get
             If Bootstrapper.IsDesignMode = True Then

@@ -326,12 +326,12 @@ Partial Public Class RequestConnectionViewModel
             ' field with no value and edit mode always shows it. Any other result falls through to
             ' False.
             Select Case UserCodeCheckVisibility("TeacherID")
-                Case DTO.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case DTO.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case DTO.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = XperiosViewModel.ViewModeEnum.read Then
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.read Then
                         'No value set
                         If Me.TeacherID Is Nothing Then
                             Return False
@@ -408,12 +408,12 @@ Partial Public Class RequestConnectionViewModel
     Public ReadOnly Property TimeInCare_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility("TimeInCare")
-                Case DTO.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case DTO.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case DTO.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = XperiosViewModel.ViewModeEnum.read Then
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.read Then
                         'No value set
                         If Me.TimeInCare = "" Then
                             Return False
@@ -482,13 +482,13 @@ Partial Public Class RequestConnectionViewModel
     Public ReadOnly Property YoungCarer_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility("YoungCarer")
-                Case DTO.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case DTO.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case DTO.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' A Boolean has no empty state, so read mode shows it even when it is False.
-                    If Me.ViewMode = XperiosViewModel.ViewModeEnum.read Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.read Then
                         Return True
                     Else
                         'Edit Mode
@@ -538,12 +538,12 @@ Partial Public Class RequestConnectionViewModel
     Public ReadOnly Property ActivityPlan_ActivityPlanDsc_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility("ActivityPlan_ActivityPlanDsc")
-                Case DTO.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case DTO.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case DTO.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = XperiosViewModel.ViewModeEnum.read Then
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.read Then
                         'No value set
                         If Me.ActivityPlan_ActivityPlanDsc = "" Then
                             Return False
@@ -580,14 +580,14 @@ Partial Public Class RequestConnectionViewModel
     Public ReadOnly Property ActivityPlan_ServiceType_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility("ActivityPlan_ServiceType")
-                Case DTO.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case DTO.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case DTO.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' Read mode has no empty test for this non-nullable value, so it shows unless
                     ' user code hides it.
-                    If Me.ViewMode = XperiosViewModel.ViewModeEnum.read Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.read Then
                         Return True
                     Else
                         'Edit Mode
@@ -619,12 +619,12 @@ Partial Public Class RequestConnectionViewModel
     Public ReadOnly Property ActivityPlan_Debtor_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility("ActivityPlan_Debtor")
-                Case DTO.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case DTO.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case DTO.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = XperiosViewModel.ViewModeEnum.read Then
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.read Then
                         'No value set
                         If Me.ActivityPlan_Debtor Is Nothing Then
                             Return False
@@ -662,12 +662,12 @@ Partial Public Class RequestConnectionViewModel
     Public ReadOnly Property ActivityPlan_ContactCategory_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility("ActivityPlan_ContactCategory")
-                Case DTO.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case DTO.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case DTO.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = XperiosViewModel.ViewModeEnum.read Then
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.read Then
                         'No value set
                         If Me.ActivityPlan_ContactCategory = Nothing Then
                             Return False
@@ -704,12 +704,12 @@ Partial Public Class RequestConnectionViewModel
     Public ReadOnly Property ActivityPlan_VenueID_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility("ActivityPlan_VenueID")
-                Case DTO.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case DTO.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case DTO.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = XperiosViewModel.ViewModeEnum.read Then
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.read Then
                         'No value set
                         If Me.ActivityPlan_VenueID Is Nothing Then
                             Return False
@@ -760,12 +760,12 @@ Partial Public Class RequestConnectionViewModel
     Public ReadOnly Property ActivityPlan_StartDate_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility("ActivityPlan_StartDate")
-                Case DTO.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case DTO.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case DTO.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = XperiosViewModel.ViewModeEnum.read Then
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.read Then
                         'No value set
                         If Me.ActivityPlan_StartDate = Nothing Then
                             Return False
@@ -816,12 +816,12 @@ Partial Public Class RequestConnectionViewModel
     Public ReadOnly Property ActivityPlan_EndDate_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility("ActivityPlan_EndDate")
-                Case DTO.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case DTO.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case DTO.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = XperiosViewModel.ViewModeEnum.read Then
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.read Then
                         'No value set
                         If Me.ActivityPlan_EndDate Is Nothing Then
                             Return False
@@ -858,14 +858,14 @@ Partial Public Class RequestConnectionViewModel
     Public ReadOnly Property ActivityPlan_Activity_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility("ActivityPlan_Activity")
-                Case DTO.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case DTO.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case DTO.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' Read mode has no empty test for this non-nullable value, so it shows unless
                     ' user code hides it.
-                    If Me.ViewMode = XperiosViewModel.ViewModeEnum.read Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.read Then
                         Return True
                     Else
                         'Edit Mode
@@ -897,12 +897,12 @@ Partial Public Class RequestConnectionViewModel
     Public ReadOnly Property ActivityPlan_GroupID_Visible() As Boolean
         Get
             Select Case UserCodeCheckVisibility("ActivityPlan_GroupID")
-                Case DTO.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case DTO.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case DTO.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = XperiosViewModel.ViewModeEnum.read Then
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.read Then
                         'No value set
                         If Me.ActivityPlan_GroupID Is Nothing Then
                             Return False

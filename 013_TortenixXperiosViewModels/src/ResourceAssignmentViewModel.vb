@@ -126,7 +126,7 @@ Partial Public Class ResourceAssignmentViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Enums.CollectionViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             Return ContactID.HasValue
                         Case Else
                             Return True
@@ -213,7 +213,7 @@ Partial Public Class ResourceAssignmentViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Enums.CollectionViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             ' Date is not nullable, so an unset DateAssigned is Date.MinValue,
                             ' which is what Nothing converts to. Comparing against Nothing
                             ' therefore hides the field in View mode only when it holds
@@ -327,7 +327,7 @@ Partial Public Class ResourceAssignmentViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Enums.CollectionViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             Return DateProvided.HasValue
                         Case Else
                             Return True
@@ -436,7 +436,7 @@ Partial Public Class ResourceAssignmentViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Enums.CollectionViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             Return DateReturnDue.HasValue
                         Case Else
                             Return True
@@ -540,7 +540,7 @@ Partial Public Class ResourceAssignmentViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Enums.CollectionViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             Return DateReturned.HasValue
                         Case Else
                             Return True
@@ -631,7 +631,7 @@ Partial Public Class ResourceAssignmentViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Enums.CollectionViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             Return HireID.HasValue
                         Case Else
                             Return True
@@ -698,7 +698,7 @@ Partial Public Class ResourceAssignmentViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Enums.CollectionViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             ' In VB, a string that is Nothing compares equal to "", so Notes
                             ' that are Nothing or empty both hide the field in View mode.
                             Return Not Notes = ""

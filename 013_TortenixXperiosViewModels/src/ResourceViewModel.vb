@@ -67,7 +67,7 @@ Partial Public Class ResourceViewModel
 
 #Region "Accessories [String]"
 
-    <VSEditor(tableName:="tblResource", columnName:="Accessories", maxLength:=256)>
+    <VSEditor("tblResource", "Accessories", maxLength:=256)>
     Public Property Accessories As String
         Get
             ' Design mode returns sample text, so the designer shows a value without touching any
@@ -126,7 +126,7 @@ Partial Public Class ResourceViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case RecordCardBaseViewModel(Of ResourceModel).ViewModes.View
+                        Case TortenixCoreEnums.ViewModes.View
                             ' VB string comparison treats Nothing as equal to "", so both a
                             ' missing and an empty value hide the field in View mode.
                             If Me.Accessories = "" Then
@@ -162,7 +162,7 @@ Partial Public Class ResourceViewModel
 
 #Region "ActivityRate [Guid]"
 
-    <VSEditor(tableName:="tblResource", columnName:="ActivityRate")>
+    <VSEditor("tblResource", "ActivityRate")>
     Public Property ActivityRate As Guid?
         Get
             If Bootstrapper.IsDesignMode Then
@@ -257,7 +257,7 @@ Partial Public Class ResourceViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case RecordCardBaseViewModel(Of ResourceModel).ViewModes.View
+                        Case TortenixCoreEnums.ViewModes.View
                             ' In View mode an unset rate hides the field. In Add and Edit it stays
                             ' shown so a rate can still be chosen.
                             If Me.ActivityRate Is Nothing Then
@@ -288,7 +288,7 @@ Partial Public Class ResourceViewModel
 
 #Region "AvailableForHire [Boolean]"
 
-    <VSEditor(tableName:="tblResource", columnName:="AvailableForHire")>
+    <VSEditor("tblResource", "AvailableForHire")>
     Public Property AvailableForHire As Boolean
         Get
             If Bootstrapper.IsDesignMode Then
@@ -335,7 +335,7 @@ Partial Public Class ResourceViewModel
                     Select Case Me.ViewMode
                         ' Empty on purpose: a Boolean has no empty state, so the field stays
                         ' visible in View mode whether it is True or False.
-                        Case RecordCardBaseViewModel(Of ResourceModel).ViewModes.View
+                        Case TortenixCoreEnums.ViewModes.View
                         Case Else 'Add / Edit / Html / Printing
                             'Do Nothing
                     End Select
@@ -361,7 +361,7 @@ Partial Public Class ResourceViewModel
 
 #Region "AvailableForSale [Boolean]"
 
-    <VSEditor(tableName:="tblResource", columnName:="AvailableForSale")>
+    <VSEditor("tblResource", "AvailableForSale")>
     Public Property AvailableForSale As Boolean
         Get
             If Bootstrapper.IsDesignMode Then
@@ -408,7 +408,7 @@ Partial Public Class ResourceViewModel
                     Select Case Me.ViewMode
                         ' Empty on purpose: the field stays visible in View mode for both True and
                         ' False.
-                        Case RecordCardBaseViewModel(Of ResourceModel).ViewModes.View
+                        Case TortenixCoreEnums.ViewModes.View
                         Case Else 'Add / Edit / Html / Printing
                             'Do Nothing
                     End Select
@@ -434,7 +434,7 @@ Partial Public Class ResourceViewModel
 
 #Region "Barcode [String]"
 
-    <VSEditor(tableName:="tblResource", columnName:="Barcode", maxLength:=20)>
+    <VSEditor("tblResource", "Barcode", maxLength:=20)>
     Public Property Barcode As String
         Get
             If Bootstrapper.IsDesignMode Then
@@ -484,7 +484,7 @@ Partial Public Class ResourceViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case RecordCardBaseViewModel(Of ResourceModel).ViewModes.View
+                        Case TortenixCoreEnums.ViewModes.View
                             ' Nothing and "" compare equal here, so a missing or empty barcode
                             ' hides the field in View mode.
                             If Me.Barcode = "" Then
@@ -529,7 +529,7 @@ Partial Public Class ResourceViewModel
         End Get
     End Property
 
-    <VSEditor(tableName:="tblResource", columnName:="CurrentValue")>
+    <VSEditor("tblResource", "CurrentValue")>
     Public Property CurrentValue As Decimal
         Get
             If Bootstrapper.IsDesignMode Then
@@ -578,7 +578,7 @@ Partial Public Class ResourceViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case RecordCardBaseViewModel(Of ResourceModel).ViewModes.View
+                        Case TortenixCoreEnums.ViewModes.View
                             ' The value cannot be missing, so zero is what hides it in View mode.
                             ' A resource whose value is exactly 0 is hidden as well.
                             If Me.CurrentValue = 0D Then
@@ -625,7 +625,7 @@ Partial Public Class ResourceViewModel
         End Get
     End Property
 
-    <VSEditor(tableName:="tblResource", columnName:="DateLastStockTake")>
+    <VSEditor("tblResource", "DateLastStockTake")>
     Public Property DateLastStockTake As Date?
         Get
             If Bootstrapper.IsDesignMode Then
@@ -697,7 +697,7 @@ Partial Public Class ResourceViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case RecordCardBaseViewModel(Of ResourceModel).ViewModes.View
+                        Case TortenixCoreEnums.ViewModes.View
                             ' In View mode a missing date hides the field. In other modes it stays
                             ' shown so a date can be entered.
                             If Me.DateLastStockTake Is Nothing Then
@@ -743,7 +743,7 @@ Partial Public Class ResourceViewModel
         End Get
     End Property
 
-    <VSEditor(tableName:="tblResource", columnName:="DateLastTested")>
+    <VSEditor("tblResource", "DateLastTested")>
     Public Property DateLastTested As Date?
         Get
             If Bootstrapper.IsDesignMode Then
@@ -814,7 +814,7 @@ Partial Public Class ResourceViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case RecordCardBaseViewModel(Of ResourceModel).ViewModes.View
+                        Case TortenixCoreEnums.ViewModes.View
                             If Me.DateLastTested Is Nothing Then
                                 Return False
                             End If
@@ -858,7 +858,7 @@ Partial Public Class ResourceViewModel
         End Get
     End Property
 
-    <VSEditor(tableName:="tblResource", columnName:="DisposedOfDate")>
+    <VSEditor("tblResource", "DisposedOfDate")>
     Public Property DisposedOfDate As Date?
         Get
             If Bootstrapper.IsDesignMode Then

@@ -37,7 +37,7 @@ Partial Public Class SLAHistoryViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' In any mode other than ReadOnly, the field is shown even when empty.
                     Select Case ViewMode
-                        Case Tortenix.Xperios.Core.FormMode.ReadOnly
+                        Case TortenixCoreEnums.formMode.ReadOnly
                             ' VB's string = operator treats Nothing as equal to "", so this one
                             ' test hides the field in read-only mode in two cases: when the status
                             ' is an empty string, and when it is Nothing because no purchase is
@@ -109,7 +109,7 @@ Partial Public Class SLAHistoryViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.Core.FormMode.ReadOnly
+                        Case TortenixCoreEnums.formMode.ReadOnly
                             If Me.PurchaseID_Tags = "" Then Return False Else Return True
                         Case Else
                             Return True
@@ -150,7 +150,7 @@ Partial Public Class SLAHistoryViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.Core.FormMode.ReadOnly
+                        Case TortenixCoreEnums.formMode.ReadOnly
                             ' A Guid? has no empty-string form, so read-only emptiness is tested
                             ' with Is Nothing. Nothing covers both a purchase without a pupil and
                             ' no purchase at all.
@@ -192,7 +192,7 @@ Partial Public Class SLAHistoryViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.Core.FormMode.ReadOnly
+                        Case TortenixCoreEnums.formMode.ReadOnly
                             If Me.PurchaseID_AcademicYear Is Nothing Then Return False Else Return True
                         Case Else
                             Return True
@@ -235,7 +235,7 @@ Partial Public Class SLAHistoryViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.Core.FormMode.ReadOnly
+                        Case TortenixCoreEnums.formMode.ReadOnly
                             ' Each term is tested separately. For example, a purchase with only
                             ' Term1 and Term2 lines set shows two term rows in read-only mode and
                             ' hides the other four.
@@ -277,7 +277,7 @@ Partial Public Class SLAHistoryViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.Core.FormMode.ReadOnly
+                        Case TortenixCoreEnums.formMode.ReadOnly
                             If Me.PurchaseID_Term2InvoiceLineID Is Nothing Then Return False Else Return True
                         Case Else
                             Return True
@@ -316,7 +316,7 @@ Partial Public Class SLAHistoryViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.Core.FormMode.ReadOnly
+                        Case TortenixCoreEnums.formMode.ReadOnly
                             If Me.PurchaseID_Term3InvoiceLineID Is Nothing Then Return False Else Return True
                         Case Else
                             Return True
@@ -355,7 +355,7 @@ Partial Public Class SLAHistoryViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.Core.FormMode.ReadOnly
+                        Case TortenixCoreEnums.formMode.ReadOnly
                             If Me.PurchaseID_Term4InvoiceLineID Is Nothing Then Return False Else Return True
                         Case Else
                             Return True
@@ -394,7 +394,7 @@ Partial Public Class SLAHistoryViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.Core.FormMode.ReadOnly
+                        Case TortenixCoreEnums.formMode.ReadOnly
                             If Me.PurchaseID_Term5InvoiceLineID Is Nothing Then Return False Else Return True
                         Case Else
                             Return True
@@ -433,7 +433,7 @@ Partial Public Class SLAHistoryViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.Core.FormMode.ReadOnly
+                        Case TortenixCoreEnums.formMode.ReadOnly
                             If Me.PurchaseID_Term6InvoiceLineID Is Nothing Then Return False Else Return True
                         Case Else
                             Return True
@@ -596,7 +596,7 @@ Partial Public Class SLAHistoryViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.Core.FormMode.ReadOnly
+                        Case TortenixCoreEnums.formMode.ReadOnly
                             ' A first name that is Nothing or "" hides only this row in read-only
                             ' mode. The last name row is decided independently.
                             If Me.PurchaseID_FirstName = "" Then Return False Else Return True
@@ -640,7 +640,7 @@ Partial Public Class SLAHistoryViewModel
                         ' Contact and debtor name rows follow the text-field rule. In read-only
                         ' mode a missing purchase hides all of them at once, because each value
                         ' then reads as Nothing.
-                        Case Tortenix.Xperios.Core.FormMode.ReadOnly
+                        Case TortenixCoreEnums.formMode.ReadOnly
                             If Me.PurchaseID_LastName = "" Then Return False Else Return True
                         Case Else
                             Return True
@@ -761,7 +761,7 @@ Partial Public Class SLAHistoryViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.Core.FormMode.ReadOnly
+                        Case TortenixCoreEnums.formMode.ReadOnly
                             ' The same VB rule applies here: a Nothing debtor first name compares
                             ' equal to "", so it is hidden in read-only mode exactly like an empty
                             ' one.
@@ -803,7 +803,7 @@ Partial Public Class SLAHistoryViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.Core.FormMode.ReadOnly
+                        Case TortenixCoreEnums.formMode.ReadOnly
                             If Me.PurchaseID_DebtorLastName = "" Then Return False Else Return True
                         Case Else
                             Return True
@@ -848,7 +848,7 @@ Partial Public Class SLAHistoryViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.Core.FormMode.ReadOnly
+                        Case TortenixCoreEnums.formMode.ReadOnly
                             ' The visibility rule tests the single contact-name string only. A
                             ' debtor with first and last names but no contact name still has this
                             ' row hidden in read-only mode.

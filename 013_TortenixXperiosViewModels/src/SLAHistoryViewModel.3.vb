@@ -25,11 +25,11 @@ Partial Public Class SLAHistoryViewModel
             Select Case UserCodeCheckVisibility("AcademicYearTerm_BreakFromDate")
                 ' The user-code hook takes priority over the view mode. Hide and Show are final,
                 ' and only Notspecified falls through to the default rule below.
-                Case ClientSDK.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case ClientSDK.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case ClientSDK.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' Only ViewMode None looks at the value. Every other view mode shows the field
                     ' even when it is empty.
                     Select Case ViewMode
@@ -142,11 +142,11 @@ Partial Public Class SLAHistoryViewModel
         Get
             '[Add/Remove code between this comment and the end comment block]	
             Select Case UserCodeCheckVisibility("AcademicYearTerm_BreakToDate")
-                Case ClientSDK.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case ClientSDK.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case ClientSDK.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
                         Case ViewModeType.None
                             If AcademicYearTerm_BreakToDate Is Nothing Then
@@ -238,11 +238,11 @@ Partial Public Class SLAHistoryViewModel
         Get
             '[Add/Remove code between this comment and the end comment block]	
             Select Case UserCodeCheckVisibility("AcademicYearTerm_DefaultFirstSession")
-                Case ClientSDK.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case ClientSDK.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case ClientSDK.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
                         Case ViewModeType.None
                             ' On a non-nullable Date, "= Nothing" compares against the default
@@ -320,11 +320,11 @@ Partial Public Class SLAHistoryViewModel
         Get
             '[Add/Remove code between this comment and the end comment block]	
             Select Case UserCodeCheckVisibility("AcademicYearTerm_DefaultSessions")
-                Case ClientSDK.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case ClientSDK.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case ClientSDK.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' This rule ignores the value. Under Notspecified the field shows in every
                     ' view mode, ViewMode None included, even when the value is 0.
                     Select Case ViewMode
@@ -407,11 +407,11 @@ Partial Public Class SLAHistoryViewModel
         Get
             '[Add/Remove code between this comment and the end comment block]	
             Select Case UserCodeCheckVisibility("AcademicYearTerm_BreakFromDate1")
-                Case ClientSDK.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case ClientSDK.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case ClientSDK.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
                         Case ViewModeType.None
                             If AcademicYearTerm_BreakFromDate1 Is Nothing Then
@@ -497,11 +497,11 @@ Partial Public Class SLAHistoryViewModel
         Get
             '[Add/Remove code between this comment and the end comment block]	
             Select Case UserCodeCheckVisibility("AcademicYearTerm_BreakToDate1")
-                Case ClientSDK.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case ClientSDK.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case ClientSDK.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
                         Case ViewModeType.None
                             If AcademicYearTerm_BreakToDate1 Is Nothing Then
@@ -587,11 +587,11 @@ Partial Public Class SLAHistoryViewModel
         Get
             '[Add/Remove code between this comment and the end comment block]	
             Select Case UserCodeCheckVisibility("AcademicYearTerm_BreakFromDate2")
-                Case ClientSDK.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case ClientSDK.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case ClientSDK.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
                         Case ViewModeType.None
                             If AcademicYearTerm_BreakFromDate2 Is Nothing Then
@@ -677,11 +677,11 @@ Partial Public Class SLAHistoryViewModel
         Get
             '[Add/Remove code between this comment and the end comment block]	
             Select Case UserCodeCheckVisibility("AcademicYearTerm_BreakToDate2")
-                Case ClientSDK.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case ClientSDK.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case ClientSDK.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
                         Case ViewModeType.None
                             If AcademicYearTerm_BreakToDate2 Is Nothing Then
@@ -767,11 +767,11 @@ Partial Public Class SLAHistoryViewModel
         Get
             '[Add/Remove code between this comment and the end comment block]	
             Select Case UserCodeCheckVisibility("AcademicYearTerm_OpenOrganisationInvoicing")
-                Case ClientSDK.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case ClientSDK.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case ClientSDK.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
                         Case ViewModeType.None
                             If AcademicYearTerm_OpenOrganisationInvoicing Is Nothing Then
@@ -856,11 +856,11 @@ Partial Public Class SLAHistoryViewModel
         Get
             '[Add/Remove code between this comment and the end comment block]	
             Select Case UserCodeCheckVisibility("AcademicYearTerm_OpenIndividualInvoicing")
-                Case ClientSDK.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case ClientSDK.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case ClientSDK.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
                         Case ViewModeType.None
                             If AcademicYearTerm_OpenIndividualInvoicing Is Nothing Then
@@ -945,11 +945,11 @@ Partial Public Class SLAHistoryViewModel
         Get
             '[Add/Remove code between this comment and the end comment block]	
             Select Case UserCodeCheckVisibility("AcademicYearTerm_OpenOrganisationApplicationInvoicing")
-                Case ClientSDK.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case ClientSDK.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case ClientSDK.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
                         Case ViewModeType.None
                             If AcademicYearTerm_OpenOrganisationApplicationInvoicing Is Nothing Then
@@ -1034,11 +1034,11 @@ Partial Public Class SLAHistoryViewModel
         Get
             '[Add/Remove code between this comment and the end comment block]	
             Select Case UserCodeCheckVisibility("AcademicYearTerm_OpenIndividualApplicationInvoicing")
-                Case ClientSDK.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case ClientSDK.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case ClientSDK.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
                         Case ViewModeType.None
                             If AcademicYearTerm_OpenIndividualApplicationInvoicing Is Nothing Then
@@ -1118,11 +1118,11 @@ Partial Public Class SLAHistoryViewModel
         Get
             '[Add/Remove code between this comment and the end comment block]	
             Select Case UserCodeCheckVisibility("ActivityPlan_ActivityPlanDsc")
-                Case ClientSDK.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case ClientSDK.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case ClientSDK.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
                         Case ViewModeType.None
                             ' VB string equality treats Nothing and "" as equal. This one test
@@ -1201,11 +1201,11 @@ Partial Public Class SLAHistoryViewModel
         Get
             '[Add/Remove code between this comment and the end comment block]	
             Select Case UserCodeCheckVisibility("ActivityPlan_ServiceType")
-                Case ClientSDK.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case ClientSDK.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case ClientSDK.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' This rule ignores the value. Under Notspecified the field shows in every
                     ' view mode, ViewMode None included.
                     Select Case ViewMode
@@ -1277,11 +1277,11 @@ Partial Public Class SLAHistoryViewModel
         Get
             '[Add/Remove code between this comment and the end comment block]	
             Select Case UserCodeCheckVisibility("ActivityPlan_Debtor")
-                Case ClientSDK.TortenixCoreEnums.CheckVisibilityEnum.Hide
+                Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
-                Case ClientSDK.TortenixCoreEnums.CheckVisibilityEnum.Show
+                Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
-                Case ClientSDK.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
+                Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
                         Case ViewModeType.None
                             ' The field is hidden in ViewMode None when the lookup is missing or

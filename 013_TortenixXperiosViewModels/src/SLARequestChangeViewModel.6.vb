@@ -104,7 +104,7 @@ Partial Public Class SLARequestChangeViewModel
     End Property
 #End Region
 #Region "Field: SLARequestID.Tags"
-    <VSEditor(Table:="tblContact", PropertyName:="Tags", MaxLength:=4000)>
+    <VSEditor("tblContact", "Tags", MaxLength:=4000)>
     Public ReadOnly Property ContactID_Tags As String
         Get
             ' A missing contact gives Nothing rather than an empty string. Callers that compare
@@ -178,7 +178,7 @@ Partial Public Class SLARequestChangeViewModel
     ''' The date stays Nothing when there is no contact or the contact has no date. The formatted
     ''' and visibility members below test HasValue rather than comparing with a sentinel date.
     ''' </summary>
-    <VSEditor(Table:="tblContact", PropertyName:="AnonymisedDate")>
+    <VSEditor("tblContact", "AnonymisedDate")>
     Public ReadOnly Property ContactID_AnonymisedDate As Nullable(Of Date)
         Get
             ' At design time a fixed sample date is returned instead of touching the lookup.
@@ -235,7 +235,7 @@ Partial Public Class SLARequestChangeViewModel
     End Property
 #End Region
 #Region "Field: SLARequestID.UserArchive"
-    <VSEditor(Table:="", PropertyName:="UserArchive")>
+    <VSEditor("", "UserArchive")>
     Public ReadOnly Property ContactID_UserArchive As Boolean
         Get
             If Bootstrapper.IsDesignMode = True Then Return False
@@ -272,7 +272,7 @@ Partial Public Class SLARequestChangeViewModel
     End Property
 #End Region
 #Region "Field: SLARequestID.DebtorArchive"
-    <VSEditor(Table:="", PropertyName:="DebtorArchive")>
+    <VSEditor("", "DebtorArchive")>
     Public ReadOnly Property ContactID_DebtorArchive As Boolean
         Get
             If Bootstrapper.IsDesignMode = True Then Return False
@@ -309,7 +309,7 @@ Partial Public Class SLARequestChangeViewModel
     End Property
 #End Region
 #Region "Field: SLARequestID.SchoolArchive"
-    <VSEditor(Table:="", PropertyName:="SchoolArchive")>
+    <VSEditor("", "SchoolArchive")>
     Public ReadOnly Property ContactID_SchoolArchive As Boolean
         Get
             If Bootstrapper.IsDesignMode = True Then Return False
@@ -346,7 +346,7 @@ Partial Public Class SLARequestChangeViewModel
     End Property
 #End Region
 #Region "Field: SLARequestID.CentreArchive"
-    <VSEditor(Table:="", PropertyName:="CentreArchive")>
+    <VSEditor("", "CentreArchive")>
     Public ReadOnly Property ContactID_CentreArchive As Boolean
         Get
             If Bootstrapper.IsDesignMode = True Then Return False
@@ -383,7 +383,7 @@ Partial Public Class SLARequestChangeViewModel
     End Property
 #End Region
 #Region "Field: SLARequestID.TeacherArchive"
-    <VSEditor(Table:="", PropertyName:="TeacherArchive")>
+    <VSEditor("", "TeacherArchive")>
     Public ReadOnly Property ContactID_TeacherArchive As Boolean
         Get
             If Bootstrapper.IsDesignMode = True Then Return False
@@ -420,7 +420,7 @@ Partial Public Class SLARequestChangeViewModel
     End Property
 #End Region
 #Region "Field: SLARequestID.BookerArchive"
-    <VSEditor(Table:="", PropertyName:="BookerArchive")>
+    <VSEditor("", "BookerArchive")>
     Public ReadOnly Property ContactID_BookerArchive As Boolean
         Get
             If Bootstrapper.IsDesignMode = True Then Return False
@@ -457,7 +457,7 @@ Partial Public Class SLARequestChangeViewModel
     End Property
 #End Region
 #Region "Field: SLARequestID.PupilArchive"
-    <VSEditor(Table:="", PropertyName:="PupilArchive")>
+    <VSEditor("", "PupilArchive")>
     Public ReadOnly Property ContactID_PupilArchive As Boolean
         Get
             If Bootstrapper.IsDesignMode = True Then Return False
@@ -494,7 +494,7 @@ Partial Public Class SLARequestChangeViewModel
     End Property
 #End Region
 #Region "Field: SLARequestID.RepairerArchive"
-    <VSEditor(Table:="", PropertyName:="RepairerArchive")>
+    <VSEditor("", "RepairerArchive")>
     Public ReadOnly Property ContactID_RepairerArchive As Boolean
         Get
             If Bootstrapper.IsDesignMode = True Then Return False
@@ -531,7 +531,7 @@ Partial Public Class SLARequestChangeViewModel
     End Property
 #End Region
 #Region "Field: SLARequestID.CustomerArchive"
-    <VSEditor(Table:="", PropertyName:="CustomerArchive")>
+    <VSEditor("", "CustomerArchive")>
     Public ReadOnly Property ContactID_CustomerArchive As Boolean
         Get
             If Bootstrapper.IsDesignMode = True Then Return False
@@ -571,7 +571,7 @@ Partial Public Class SLARequestChangeViewModel
     ''' <summary>
     ''' The account number comes from the linked contact; a missing contact gives Nothing.
     ''' </summary>
-    <VSEditor(Table:="", PropertyName:="AccountNo", MaxLength:=30)>
+    <VSEditor("", "AccountNo", MaxLength:=30)>
     Public ReadOnly Property ContactID_AccountNo As String
         Get
             If Bootstrapper.IsDesignMode = True Then Return "(AccountNo Value)"
@@ -614,7 +614,7 @@ Partial Public Class SLARequestChangeViewModel
     ''' This is an Integer field, so Return Nothing on a missing contact yields 0. To callers, "no
     ''' contact" and a customer number of 0 are the same value.
     ''' </summary>
-    <VSEditor(Table:="", PropertyName:="CustomerNo")>
+    <VSEditor("", "CustomerNo")>
     Public ReadOnly Property ContactID_CustomerNo As Integer
         Get
             ' The design-time sample is 1, a non-zero value, which the View-mode test below treats
@@ -660,7 +660,7 @@ Partial Public Class SLARequestChangeViewModel
     ''' Area keys are Nullable(Of Guid). No contact or no area gives a value whose HasValue is
     ''' False, and that is the only thing the View-mode test checks.
     ''' </summary>
-    <VSEditor(Table:="tblSchool", PropertyName:="SchoolArea")>
+    <VSEditor("tblSchool", "SchoolArea")>
     Public ReadOnly Property ContactID_SchoolArea As Nullable(Of Guid)
         Get
             If Bootstrapper.IsDesignMode = True Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
@@ -700,7 +700,7 @@ Partial Public Class SLARequestChangeViewModel
     End Property
 #End Region
 #Region "Field: SLARequestID.CentreArea"
-    <VSEditor(Table:="tblSchool", PropertyName:="CentreArea")>
+    <VSEditor("tblSchool", "CentreArea")>
     Public ReadOnly Property ContactID_CentreArea As Nullable(Of Guid)
         Get
             If Bootstrapper.IsDesignMode = True Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
@@ -740,7 +740,7 @@ Partial Public Class SLARequestChangeViewModel
     End Property
 #End Region
 #Region "Field: SLARequestID.TeacherArea"
-    <VSEditor(Table:="tblSchool", PropertyName:="TeacherArea")>
+    <VSEditor("tblSchool", "TeacherArea")>
     Public ReadOnly Property ContactID_TeacherArea As Nullable(Of Guid)
         Get
             If Bootstrapper.IsDesignMode = True Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
@@ -780,7 +780,7 @@ Partial Public Class SLARequestChangeViewModel
     End Property
 #End Region
 #Region "Field: SLARequestID.SchoolName"
-    <VSEditor(Table:="", PropertyName:="SchoolName", MaxLength:=100)>
+    <VSEditor("", "SchoolName", MaxLength:=100)>
     Public ReadOnly Property ContactID_SchoolName As String
         Get
             If Bootstrapper.IsDesignMode = True Then Return "(SchoolName Value)"
@@ -825,7 +825,7 @@ Partial Public Class SLARequestChangeViewModel
     ''' <value></value>
     ''' <returns></returns>
     ''' <remarks>This Property returns ContactName</remarks>
-    <VSEditor(Table:="tblContact", PropertyName:="ContactName", MaxLength:=100)>
+    <VSEditor("tblContact", "ContactName", MaxLength:=100)>
     Public ReadOnly Property SchoolID_ContactName() As String
         Get
             ' The school-side related fields read from SchoolID_SchoolLK, not from the contact
@@ -873,7 +873,7 @@ Partial Public Class SLARequestChangeViewModel
     ''' <value></value>
     ''' <returns></returns>
     ''' <remarks>This Property returns DFENumber</remarks>
-    <VSEditor(Table:="tblSchool", PropertyName:="DFENumber", MaxLength:=20)>
+    <VSEditor("tblSchool", "DFENumber", MaxLength:=20)>
     Public ReadOnly Property SchoolID_DFENumber() As String
         Get
             If Bootstrapper.IsDesignMode = True Then Return "(DFENumber Value)"
@@ -918,7 +918,7 @@ Partial Public Class SLARequestChangeViewModel
     ''' <value></value>
     ''' <returns></returns>
     ''' <remarks>This Property returns BillingMethod</remarks>
-    <VSEditor(Table:="tblSchool", PropertyName:="BillingMethod", MaxLength:=1)>
+    <VSEditor("tblSchool", "BillingMethod", MaxLength:=1)>
     Public ReadOnly Property SchoolID_BillingMethod() As String
         Get
             ' The design-time sample "E" is one of the codes the formatted property maps, so the

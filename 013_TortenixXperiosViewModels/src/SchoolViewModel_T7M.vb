@@ -22,7 +22,7 @@ Partial Public Class SchoolViewModel
                     ' In VB, Nothing = "" is True for strings, so a missing value and an empty
                     ' string are both hidden in View mode.
                     Select Case ViewMode
-                        Case Bootstrapper.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             Return Not Manager_LastName = ""
                         Case Else
                             Return True
@@ -71,7 +71,7 @@ Partial Public Class SchoolViewModel
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Bootstrapper.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             Return Not Manager_Email = ""
                         Case Else
                             Return True
@@ -108,7 +108,7 @@ Partial Public Class SchoolViewModel
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Bootstrapper.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             Return Not Manager_WorkEmail = ""
                         Case Else
                             Return True
@@ -144,7 +144,7 @@ Partial Public Class SchoolViewModel
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Bootstrapper.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             Return Not Manager_Mobile1 = ""
                         Case Else
                             Return True
@@ -186,7 +186,7 @@ Partial Public Class SchoolViewModel
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Bootstrapper.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             Return Not Manager_AddressLine1 = ""
                         Case Else
                             Return True
@@ -222,7 +222,7 @@ Partial Public Class SchoolViewModel
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Bootstrapper.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             Return Not Manager_AddressLine2 = ""
                         Case Else
                             Return True
@@ -259,7 +259,7 @@ Partial Public Class SchoolViewModel
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Bootstrapper.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             Return Not Manager_Town = ""
                         Case Else
                             Return True
@@ -296,7 +296,7 @@ Partial Public Class SchoolViewModel
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Bootstrapper.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             Return Not Manager_County = ""
                         Case Else
                             Return True
@@ -333,7 +333,7 @@ Partial Public Class SchoolViewModel
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Bootstrapper.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             Return Not Manager_PostCode = ""
                         Case Else
                             Return True
@@ -372,7 +372,7 @@ Partial Public Class SchoolViewModel
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Bootstrapper.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             ' For a Guid? the emptiness test is Nothing rather than a string
                             ' comparison.
                             Return Manager_ZendevioContactID IsNot Nothing
@@ -411,7 +411,7 @@ Partial Public Class SchoolViewModel
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Bootstrapper.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             ' Unlike the text fields, this flag stays visible in View mode
                             ' whatever its value, unless it is hidden explicitly.
                             Return True
@@ -458,7 +458,7 @@ Partial Public Class SchoolViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
                     Select Case ViewMode
-                        Case Bootstrapper.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             Return Not Ward_WardDsc = ""
                         Case Else
                             Return True
@@ -498,7 +498,7 @@ Partial Public Class SchoolViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
                     Select Case ViewMode
-                        Case Bootstrapper.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             ' A Nothing LocalAuthority hides the field in View mode; any value
                             ' shows it.
                             Return Not Ward_LocalAuthority Is Nothing
@@ -536,7 +536,7 @@ Partial Public Class SchoolViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' Archive is shown in every mode unless it is hidden explicitly.
                     Select Case ViewMode
-                        Case Bootstrapper.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             Return True
                         Case Else
                             Return True

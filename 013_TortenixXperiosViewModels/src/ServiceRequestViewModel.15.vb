@@ -97,7 +97,7 @@ Partial Public Class ServiceRequestViewModel
                     ' Only view mode hides an empty period. Every other mode shows the field, even
                     ' when the value is 0.
                     Select Case Me.ViewMode
-                        Case ListModifyItemBaseViewModel.ViewModeEnum.ViewMode
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
                             ' Comparing an Integer with Nothing compares it with 0. So in view
                             ' mode a period of 0 is hidden, and so is a request without a service
                             ' type, because the value getter then returns 0. Returning Nothing
@@ -402,7 +402,7 @@ Partial Public Class ServiceRequestViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case ListModifyItemBaseViewModel.ViewModeEnum.ViewMode
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
                             ' In Visual Basic a Nothing string compares equal to "". In view mode
                             ' the field is therefore hidden both for an empty code and for a
                             ' request without a service type. Returning Nothing here yields False.
@@ -701,7 +701,7 @@ Partial Public Class ServiceRequestViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case ListModifyItemBaseViewModel.ViewModeEnum.ViewMode
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
                             ' Only a missing Guid hides the field in view mode. Any non-null Guid
                             ' counts as a value and is shown. Returning Nothing yields False.
                             If ServiceType_TeacherActivityType Is Nothing Then
@@ -919,7 +919,7 @@ Partial Public Class ServiceRequestViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case ListModifyItemBaseViewModel.ViewModeEnum.ViewMode
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
                             ' A Nothing string compares equal to "", so in view mode the text is
                             ' hidden when it is empty and also when there is no service type.
                             ' Returning Nothing yields False.
@@ -973,7 +973,7 @@ Partial Public Class ServiceRequestViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case ListModifyItemBaseViewModel.ViewModeEnum.ViewMode
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
                             ' A Nothing string compares equal to "", so in view mode the text is
                             ' hidden when it is empty and also when there is no service type.
                             ' Returning Nothing yields False.

@@ -52,7 +52,7 @@ Partial Public Class ServiceRequestViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' Only Normal view hides empty values. Other view modes always show the field.
-                    If Me.ViewMode = Required.Generic.ViewModeEnum.Normal Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Normal Then
                         If Debtor_GiftAidAgreementDate.HasValue = False Then
                             Return False
                         Else
@@ -117,7 +117,7 @@ Partial Public Class ServiceRequestViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Required.Generic.ViewModeEnum.Normal Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Normal Then
                         ' An empty reminder date, including a missing debtor, hides the field in
                         ' Normal view.
                         If Debtor_LastPaymentReminder.HasValue = False Then
@@ -186,7 +186,7 @@ Partial Public Class ServiceRequestViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Required.Generic.ViewModeEnum.Normal Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Normal Then
                         ' A zero balance hides the field in Normal view. Negative balances are
                         ' non-zero and stay visible. A missing debtor also lands here, because it
                         ' reads as 0.
@@ -249,7 +249,7 @@ Partial Public Class ServiceRequestViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Required.Generic.ViewModeEnum.Normal Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Normal Then
                         ' Zero scheduled payments, including a missing debtor read as 0, hide the
                         ' field in Normal view. Any non-zero amount, negative or positive, shows
                         ' it.
@@ -313,7 +313,7 @@ Partial Public Class ServiceRequestViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Required.Generic.ViewModeEnum.Normal Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Normal Then
                         ' An empty invoice date, including a missing debtor, hides the field in
                         ' Normal view.
                         If Debtor_LastInvoiceDate.HasValue = False Then
@@ -376,7 +376,7 @@ Partial Public Class ServiceRequestViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Required.Generic.ViewModeEnum.Normal Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Normal Then
                         ' An empty payment date, including a missing debtor, hides the field in
                         ' Normal view.
                         If Debtor_LastPaymentDate.HasValue = False Then
@@ -456,7 +456,7 @@ Partial Public Class ServiceRequestViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Required.Generic.ViewModeEnum.Normal Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Normal Then
                         ' VB string equality treats Nothing as equal to "". A missing debtor, a
                         ' Nothing status and an empty status therefore all hide the field in
                         ' Normal view.
@@ -604,7 +604,7 @@ Partial Public Class ServiceRequestViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Required.Generic.ViewModeEnum.Normal Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Normal Then
                         ' Nothing and "" both count as empty here, so a missing debtor hides the
                         ' field in Normal view.
                         If Debtor_ContactName = "" Then
@@ -655,7 +655,7 @@ Partial Public Class ServiceRequestViewModel
                     ' Both branches return True. A Boolean has no empty state, so the field shows
                     ' in every view mode unless a user override hides it.
                     Select Case Me.ViewMode
-                        Case Required.Generic.ViewModeEnum.Normal
+                        Case TortenixCoreEnums.ViewModeEnum.Normal
                             Return True
                         Case Else
                             Return True
@@ -697,7 +697,7 @@ Partial Public Class ServiceRequestViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Required.Generic.ViewModeEnum.Normal Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Normal Then
                         ' Comparing an Integer with Nothing compares it with 0. Category 0 and a
                         ' missing debtor both hide the field in Normal view.
                         If Debtor_ContactCategory = Nothing Then
@@ -743,7 +743,7 @@ Partial Public Class ServiceRequestViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Required.Generic.ViewModeEnum.Normal Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Normal Then
                         ' Nothing and "" both count as empty, so a missing title hides the field
                         ' in Normal view.
                         If Debtor_Title = "" Then
@@ -789,7 +789,7 @@ Partial Public Class ServiceRequestViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Required.Generic.ViewModeEnum.Normal Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Normal Then
                         ' Nothing and "" both count as empty, so a missing first name hides the
                         ' field in Normal view.
                         If Debtor_FirstName = "" Then
@@ -835,7 +835,7 @@ Partial Public Class ServiceRequestViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Required.Generic.ViewModeEnum.Normal Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Normal Then
                         ' Nothing and "" both count as empty, so a missing last name hides the
                         ' field in Normal view.
                         If Debtor_LastName = "" Then
@@ -881,7 +881,7 @@ Partial Public Class ServiceRequestViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Required.Generic.ViewModeEnum.Normal Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Normal Then
                         ' Nothing and "" both count as empty, so a missing first address line
                         ' hides the field in Normal view.
                         If Debtor_AddressLine1 = "" Then
@@ -927,7 +927,7 @@ Partial Public Class ServiceRequestViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Required.Generic.ViewModeEnum.Normal Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Normal Then
                         ' Nothing and "" both count as empty, so a missing second address line
                         ' hides the field in Normal view.
                         If Debtor_AddressLine2 = "" Then
@@ -973,7 +973,7 @@ Partial Public Class ServiceRequestViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Required.Generic.ViewModeEnum.Normal Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Normal Then
                         ' Nothing and "" both count as empty, so a missing town hides the field in
                         ' Normal view.
                         If Debtor_Town = "" Then

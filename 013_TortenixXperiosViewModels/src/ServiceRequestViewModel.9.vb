@@ -21,7 +21,7 @@ Partial Public Class ServiceRequestViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Interfaces.Enums.ViewModeEnum.Update_ReadOnly
+                        Case TortenixCoreEnums.ViewModeEnum.Update_ReadOnly
                             ' As with the other text fields, Nothing and "" both count as
                             ' empty here, so the county is hidden in read-only mode when it
                             ' has no text.
@@ -75,7 +75,7 @@ Partial Public Class ServiceRequestViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Interfaces.Enums.ViewModeEnum.Update_ReadOnly
+                        Case TortenixCoreEnums.ViewModeEnum.Update_ReadOnly
                             ' VB string comparison treats Nothing as equal to "". So a null
                             ' postcode and a missing Debtor_DebtorLK both hide the field in
                             ' read-only mode, while a single space counts as a value and
@@ -112,7 +112,7 @@ Partial Public Class ServiceRequestViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Interfaces.Enums.ViewModeEnum.Update_ReadOnly
+                        Case TortenixCoreEnums.ViewModeEnum.Update_ReadOnly
                             Return (Debtor_Email <> "")
                         Case Else
                             Return True
@@ -145,7 +145,7 @@ Partial Public Class ServiceRequestViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Interfaces.Enums.ViewModeEnum.Update_ReadOnly
+                        Case TortenixCoreEnums.ViewModeEnum.Update_ReadOnly
                             Return (Debtor_FinanceEmail <> "")
                         Case Else
                             Return True
@@ -178,7 +178,7 @@ Partial Public Class ServiceRequestViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Interfaces.Enums.ViewModeEnum.Update_ReadOnly
+                        Case TortenixCoreEnums.ViewModeEnum.Update_ReadOnly
                             Return (Debtor_Mobile1 <> "")
                         Case Else
                             Return True
@@ -211,7 +211,7 @@ Partial Public Class ServiceRequestViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Interfaces.Enums.ViewModeEnum.Update_ReadOnly
+                        Case TortenixCoreEnums.ViewModeEnum.Update_ReadOnly
                             Return (Debtor_LandLine1 <> "")
                         Case Else
                             Return True
@@ -244,7 +244,7 @@ Partial Public Class ServiceRequestViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Interfaces.Enums.ViewModeEnum.Update_ReadOnly
+                        Case TortenixCoreEnums.ViewModeEnum.Update_ReadOnly
                             ' For a Guid? property, IsNot Nothing only tests whether a value
                             ' is present. In read-only mode, a contact without a
                             ' ZendevioContactID hides the field.
@@ -347,7 +347,7 @@ Partial Public Class ServiceRequestViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Interfaces.Enums.ViewModeEnum.Update_ReadOnly
+                        Case TortenixCoreEnums.ViewModeEnum.Update_ReadOnly
                             ' Hidden in read-only mode only when the item has no Prospectus
                             ' value.
                             Return (ProspectusItem_Prospectus IsNot Nothing)
@@ -382,7 +382,7 @@ Partial Public Class ServiceRequestViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Interfaces.Enums.ViewModeEnum.Update_ReadOnly
+                        Case TortenixCoreEnums.ViewModeEnum.Update_ReadOnly
                             ' Hidden in read-only mode only when the item has no venue.
                             Return (ProspectusItem_VenueID IsNot Nothing)
                         Case Else
@@ -483,7 +483,7 @@ Partial Public Class ServiceRequestViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Interfaces.Enums.ViewModeEnum.Update_ReadOnly
+                        Case TortenixCoreEnums.ViewModeEnum.Update_ReadOnly
                             ' Hidden in read-only mode only when no additional information
                             ' form is set. The hire form below follows the same rule
                             ' independently, so either can show without the other.
@@ -519,7 +519,7 @@ Partial Public Class ServiceRequestViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Interfaces.Enums.ViewModeEnum.Update_ReadOnly
+                        Case TortenixCoreEnums.ViewModeEnum.Update_ReadOnly
                             ' Hidden in read-only mode only when no hire information form is
                             ' set. Its visibility does not depend on
                             ' ProspectusItem_HireAvailable.
@@ -663,7 +663,7 @@ Partial Public Class ServiceRequestViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Interfaces.Enums.ViewModeEnum.Update_ReadOnly
+                        Case TortenixCoreEnums.ViewModeEnum.Update_ReadOnly
                             ' An Integer compared with Nothing is compared with 0, so in
                             ' Update_ReadOnly mode a FromSchoolYear of 0 hides the field,
                             ' while 7 gives 7 <> 0 and shows it. The AgeFrom and AgeTo fields
@@ -700,7 +700,7 @@ Partial Public Class ServiceRequestViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Interfaces.Enums.ViewModeEnum.Update_ReadOnly
+                        Case TortenixCoreEnums.ViewModeEnum.Update_ReadOnly
                             ' Same rule as FromSchoolYear: Nothing here means 0. A
                             ' ToSchoolYear of 0 is treated as empty and hidden in read-only
                             ' mode, and any other value, such as 11, shows.
@@ -736,7 +736,7 @@ Partial Public Class ServiceRequestViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Interfaces.Enums.ViewModeEnum.Update_ReadOnly
+                        Case TortenixCoreEnums.ViewModeEnum.Update_ReadOnly
                             ' Hidden in read-only mode only when no teacher is assigned to the
                             ' item.
                             Return (ProspectusItem_TeacherID IsNot Nothing)

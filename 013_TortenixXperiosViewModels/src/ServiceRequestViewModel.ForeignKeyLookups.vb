@@ -169,4 +169,32 @@ Partial Public Class ServiceRequestViewModel
         End Set
     End Property
 
+    Public Property ProspectusItem_ProspectusItemLK As LKProspectusItemViewModel
+        Get
+            If ProspectusItemLK Is Nothing OrElse ProspectusItem Is Nothing Then Return Nothing
+            ' The cached entry is kept while its ID equals ProspectusItem; otherwise the list is searched again.
+            If m_ProspectusItem_ProspectusItemLK Is Nothing OrElse m_ProspectusItem_ProspectusItemLK.ID <> ProspectusItem Then
+                For Each lookupItem As LKProspectusItemViewModel In ProspectusItemLK
+                    If lookupItem.ID = ProspectusItem Then
+                        m_ProspectusItem_ProspectusItemLK = lookupItem
+                        Exit For
+                    End If
+                Next
+            End If
+            Return m_ProspectusItem_ProspectusItemLK
+        End Get
+        Set(value As LKProspectusItemViewModel)
+            ' Setting Nothing clears the cached entry and leaves ProspectusItem as it is.
+            m_ProspectusItem_ProspectusItemLK = value
+            If m_ProspectusItem_ProspectusItemLK IsNot Nothing AndAlso (ProspectusItem Is Nothing OrElse ProspectusItem <> m_ProspectusItem_ProspectusItemLK.ID) Then
+                ProspectusItem = m_ProspectusItem_ProspectusItemLK.ID
+                If Attached Then
+                    ParentCollection.Modified = True
+                Else
+                    Modified = True
+                End If
+            End If
+        End Set
+    End Property
+
 End Class

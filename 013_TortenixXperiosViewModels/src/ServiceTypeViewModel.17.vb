@@ -76,7 +76,7 @@ Partial Public Class ServiceTypeViewModel
         Select Case LKName
             Case "ServiceType"
                 ' The ServiceType lookup offers only unarchived Application Area types.
-                Return LKList.Where(Function(x As ILKServiceTypeViewModel) x.Archive = False AndAlso x.ServiceTypeCategory = Enums.ServiceTypeCategoryEnum.ApplicationArea).ToList
+                Return LKList.Where(Function(x As ILKServiceTypeViewModel) x.Archive = False AndAlso x.ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.ApplicationArea).ToList
             Case Else
                 Return MyBase.FilterLookup(LKName, LKList)
         End Select
@@ -205,7 +205,7 @@ Partial Public Class ServiceTypeViewModel
 
         ' Email Area types are exempt from the sender and reply address checks. They also keep an
         ' empty full description.
-        If Not ServiceTypeCategory = Enums.ServiceTypeCategoryEnum.EmailArea Then
+        If Not ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.EmailArea Then
             If FromEmail = "" Then
                 Reply.ErrorContext = New ErrorContext(XperiosLanguage.GetLanguageString("STFromEmailError", "Please provide a valid 'From Email' to be used when sending automated emails for this Service Type"), "", "")
                 Reply.Success = False

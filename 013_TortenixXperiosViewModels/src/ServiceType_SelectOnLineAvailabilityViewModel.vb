@@ -118,7 +118,7 @@ End Class
 
 #Region "Database linked properties"
 
-    <VSEditor(ModelName:="tblServiceTypeCategory", FieldName:=NameOf(ServiceType_SelectOnLineAvailabilityModel.ServiceTypeCategory))>
+    <VSEditor("tblServiceTypeCategory", NameOf(ServiceType_SelectOnLineAvailabilityModel.ServiceTypeCategory))>
     Public Property ServiceTypeCategory As Byte
         Get
             If Bootstrapper.IsDesignMode Then
@@ -192,7 +192,7 @@ End Class
         End Get
     End Property
 
-    <VSEditor(ModelName:="tblServiceTypeCategory", FieldName:=NameOf(ServiceType_SelectOnLineAvailabilityModel.ServiceTypeCategoryDsc), MaxLength:=50)>
+    <VSEditor("tblServiceTypeCategory", NameOf(ServiceType_SelectOnLineAvailabilityModel.ServiceTypeCategoryDsc), MaxLength:=50)>
     Public Property ServiceTypeCategoryDsc As String
         Get
             If Bootstrapper.IsDesignMode Then

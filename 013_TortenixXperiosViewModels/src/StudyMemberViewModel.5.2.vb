@@ -21,7 +21,7 @@ Partial Public Class StudyMemberViewModel
     ''' <summary> 
     ''' Gets Application Date Time
     ''' </summary>
-    <VSEditor(DbTable:="tblAuditionApplicant", DbField:="ApplicationDateTime")>
+    <VSEditor("tblAuditionApplicant", "ApplicationDateTime")>
     Public ReadOnly Property AuditionApplicant_ApplicationDateTime As Date
         Get
             ' The string literal becomes a Date by implicit conversion, which needs Option Strict
@@ -75,7 +75,7 @@ Partial Public Class StudyMemberViewModel
     ''' <summary> 
     ''' Gets Application Ref   
     ''' </summary>
-    <VSEditor(DbTable:="tblAuditionApplicant", DbField:="ApplicationRef", MaxLength:=20)>
+    <VSEditor("tblAuditionApplicant", "ApplicationRef", MaxLength:=20)>
     Public ReadOnly Property AuditionApplicant_ApplicationRef As String
         Get
             ' The sample text is non-empty, so AutoHide keeps the field visible in the designer.
@@ -115,7 +115,7 @@ Partial Public Class StudyMemberViewModel
     ''' <summary> 
     ''' Gets Fee
     ''' </summary>
-    <VSEditor(DbTable:="tblAuditionApplicant", DbField:="Fee")>
+    <VSEditor("tblAuditionApplicant", "Fee")>
     Public ReadOnly Property AuditionApplicant_Fee As Decimal
         Get
             ' The sample amount of 1 is non-zero, so AutoHide does not hide it in the designer,
@@ -168,7 +168,7 @@ Partial Public Class StudyMemberViewModel
     ''' <summary> 
     ''' Gets Discount Code ID
     ''' </summary>
-    <VSEditor(DbTable:="tblAuditionApplicant", DbField:="DiscountCodeID")>
+    <VSEditor("tblAuditionApplicant", "DiscountCodeID")>
     Public ReadOnly Property AuditionApplicant_DiscountCodeID As Guid?
         Get
             If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
@@ -205,7 +205,7 @@ Partial Public Class StudyMemberViewModel
     ''' <summary> 
     ''' Gets Discount Code Amt
     ''' </summary>
-    <VSEditor(DbTable:="tblAuditionApplicant", DbField:="DiscountCodeAmt")>
+    <VSEditor("tblAuditionApplicant", "DiscountCodeAmt")>
     Public ReadOnly Property AuditionApplicant_DiscountCodeAmt As Decimal
         Get
             If Bootstrapper.IsDesignMode Then Return 1
@@ -256,7 +256,7 @@ Partial Public Class StudyMemberViewModel
     ''' <summary> 
     ''' Gets Bursary 1
     ''' </summary>
-    <VSEditor(DbTable:="tblAuditionApplicant", DbField:="Bursary1")>
+    <VSEditor("tblAuditionApplicant", "Bursary1")>
     Public ReadOnly Property AuditionApplicant_Bursary1 As Guid?
         Get
             If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
@@ -295,7 +295,7 @@ Partial Public Class StudyMemberViewModel
     ''' <summary> 
     ''' Gets Bursary 2
     ''' </summary>
-    <VSEditor(DbTable:="tblAuditionApplicant", DbField:="Bursary2")>
+    <VSEditor("tblAuditionApplicant", "Bursary2")>
     Public ReadOnly Property AuditionApplicant_Bursary2 As Guid?
         Get
             If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
@@ -334,7 +334,7 @@ Partial Public Class StudyMemberViewModel
     ''' <summary> 
     ''' Gets Bursary 1Amt
     ''' </summary>
-    <VSEditor(DbTable:="tblAuditionApplicant", DbField:="Bursary1Amt")>
+    <VSEditor("tblAuditionApplicant", "Bursary1Amt")>
     Public ReadOnly Property AuditionApplicant_Bursary1Amt As Decimal
         Get
             If Bootstrapper.IsDesignMode Then Return 1
@@ -383,7 +383,7 @@ Partial Public Class StudyMemberViewModel
     ''' <summary> 
     ''' Gets Bursary 2Amt
     ''' </summary>
-    <VSEditor(DbTable:="tblAuditionApplicant", DbField:="Bursary2Amt")>
+    <VSEditor("tblAuditionApplicant", "Bursary2Amt")>
     Public ReadOnly Property AuditionApplicant_Bursary2Amt As Decimal
         Get
             If Bootstrapper.IsDesignMode Then Return 1

@@ -27,11 +27,11 @@ Partial Public Class StudyMemberViewModel
                     ' With no override, the archive flag is visible in every view mode, including
                     ' modes not listed here.
                     Select Case ViewMode
-                        Case TortenixEnums.PopupModeEnum.create
+                        Case TortenixCoreEnums.ViewModeEnum.create
                             Return True
-                        Case TortenixEnums.PopupModeEnum.update
+                        Case TortenixCoreEnums.ViewModeEnum.update
                             Return True
-                        Case TortenixEnums.PopupModeEnum.view
+                        Case TortenixCoreEnums.ViewModeEnum.view
                             Return True
                         Case Else
                             Return True
@@ -105,13 +105,13 @@ Partial Public Class StudyMemberViewModel
             Select Case UserCodeCheckVisibility("InvoiceTransID_TransNo")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case TortenixEnums.PopupModeEnum.create
+                        Case TortenixCoreEnums.ViewModeEnum.create
                             ' This compares with 0, so in create mode the number is hidden both
                             ' when no record is loaded and when TransNo is 0.
                             Return (InvoiceTransID_TransNo <> Nothing)
-                        Case TortenixEnums.PopupModeEnum.update
+                        Case TortenixCoreEnums.ViewModeEnum.update
                             Return True
-                        Case TortenixEnums.PopupModeEnum.view
+                        Case TortenixCoreEnums.ViewModeEnum.view
                             Return True
                         Case Else
                             Return True
@@ -184,14 +184,14 @@ Partial Public Class StudyMemberViewModel
             Select Case UserCodeCheckVisibility("InvoiceTransID_TransDate")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case TortenixEnums.PopupModeEnum.create
+                        Case TortenixCoreEnums.ViewModeEnum.create
                             ' Comparing with Nothing compares with DateTime.MinValue. In create
                             ' mode the date stays hidden when no invoice record is loaded, and
                             ' also when the record really holds that minimum date.
                             Return (InvoiceTransID_TransDate <> Nothing)
-                        Case TortenixEnums.PopupModeEnum.update
+                        Case TortenixCoreEnums.ViewModeEnum.update
                             Return True
-                        Case TortenixEnums.PopupModeEnum.view
+                        Case TortenixCoreEnums.ViewModeEnum.view
                             Return True
                         Case Else
                             Return True
@@ -244,13 +244,13 @@ Partial Public Class StudyMemberViewModel
             Select Case UserCodeCheckVisibility("InvoiceTransID_Debtor")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case TortenixEnums.PopupModeEnum.create
+                        Case TortenixCoreEnums.ViewModeEnum.create
                             ' Debtor is shown in every mode regardless of its value. Fields such
                             ' as TransNo instead hide empty values in create mode.
                             Return True
-                        Case TortenixEnums.PopupModeEnum.update
+                        Case TortenixCoreEnums.ViewModeEnum.update
                             Return True
-                        Case TortenixEnums.PopupModeEnum.view
+                        Case TortenixCoreEnums.ViewModeEnum.view
                             Return True
                         Case Else
                             Return True
@@ -320,14 +320,14 @@ Partial Public Class StudyMemberViewModel
             Select Case UserCodeCheckVisibility("InvoiceTransID_TransValue")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case TortenixEnums.PopupModeEnum.create
+                        Case TortenixCoreEnums.ViewModeEnum.create
                             ' Comparing with Nothing compares with 0. In create mode the value
                             ' stays hidden both when no record is loaded and when a loaded invoice
                             ' has a TransValue of 0.
                             Return (InvoiceTransID_TransValue <> Nothing)
-                        Case TortenixEnums.PopupModeEnum.update
+                        Case TortenixCoreEnums.ViewModeEnum.update
                             Return True
-                        Case TortenixEnums.PopupModeEnum.view
+                        Case TortenixCoreEnums.ViewModeEnum.view
                             Return True
                         Case Else
                             Return True
@@ -393,13 +393,13 @@ Partial Public Class StudyMemberViewModel
             Select Case UserCodeCheckVisibility("InvoiceTransID_PaidValue")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case TortenixEnums.PopupModeEnum.create
+                        Case TortenixCoreEnums.ViewModeEnum.create
                             ' The field is hidden in create mode whenever PaidValue is 0, whether
                             ' or not an invoice record is loaded.
                             Return (InvoiceTransID_PaidValue <> Nothing)
-                        Case TortenixEnums.PopupModeEnum.update
+                        Case TortenixCoreEnums.ViewModeEnum.update
                             Return True
-                        Case TortenixEnums.PopupModeEnum.view
+                        Case TortenixCoreEnums.ViewModeEnum.view
                             Return True
                         Case Else
                             Return True
@@ -486,14 +486,14 @@ Partial Public Class StudyMemberViewModel
             Select Case UserCodeCheckVisibility("InvoiceTransID_Status")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case TortenixEnums.PopupModeEnum.create
+                        Case TortenixCoreEnums.ViewModeEnum.create
                             ' Visual Basic's = and <> treat a Nothing string as equal to "". So a
                             ' missing record, a null status and an empty status all hide the field
                             ' in create mode.
                             Return (InvoiceTransID_Status <> "")
-                        Case TortenixEnums.PopupModeEnum.update
+                        Case TortenixCoreEnums.ViewModeEnum.update
                             Return True
-                        Case TortenixEnums.PopupModeEnum.view
+                        Case TortenixCoreEnums.ViewModeEnum.view
                             Return True
                         Case Else
                             Return True
@@ -609,14 +609,14 @@ Partial Public Class StudyMemberViewModel
             Select Case UserCodeCheckVisibility("InvoiceTransID_OrderNo")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case TortenixEnums.PopupModeEnum.create
+                        Case TortenixCoreEnums.ViewModeEnum.create
                             ' Nothing and "" compare equal here. The order number is hidden in
                             ' create mode when the record is missing, when OrderNo is null, or
                             ' when it is empty.
                             Return (InvoiceTransID_OrderNo <> "")
-                        Case TortenixEnums.PopupModeEnum.update
+                        Case TortenixCoreEnums.ViewModeEnum.update
                             Return True
-                        Case TortenixEnums.PopupModeEnum.view
+                        Case TortenixCoreEnums.ViewModeEnum.view
                             Return True
                         Case Else
                             Return True
@@ -667,13 +667,13 @@ Partial Public Class StudyMemberViewModel
             Select Case UserCodeCheckVisibility("InvoiceTransID_InvoiceHeading")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case TortenixEnums.PopupModeEnum.create
+                        Case TortenixCoreEnums.ViewModeEnum.create
                             ' Same rule as OrderNo: a missing, null or empty heading hides the
                             ' field in create mode.
                             Return (InvoiceTransID_InvoiceHeading <> "")
-                        Case TortenixEnums.PopupModeEnum.update
+                        Case TortenixCoreEnums.ViewModeEnum.update
                             Return True
-                        Case TortenixEnums.PopupModeEnum.view
+                        Case TortenixCoreEnums.ViewModeEnum.view
                             Return True
                         Case Else
                             Return True
@@ -727,11 +727,11 @@ Partial Public Class StudyMemberViewModel
             Select Case UserCodeCheckVisibility("InvoiceTransID_AcademicYear")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case TortenixEnums.PopupModeEnum.create
+                        Case TortenixCoreEnums.ViewModeEnum.create
                             Return True
-                        Case TortenixEnums.PopupModeEnum.update
+                        Case TortenixCoreEnums.ViewModeEnum.update
                             Return True
-                        Case TortenixEnums.PopupModeEnum.view
+                        Case TortenixCoreEnums.ViewModeEnum.view
                             Return True
                         Case Else
                             Return True
@@ -784,13 +784,13 @@ Partial Public Class StudyMemberViewModel
             Select Case UserCodeCheckVisibility("InvoiceTransID_AcademicYearTerm")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case TortenixEnums.PopupModeEnum.create
+                        Case TortenixCoreEnums.ViewModeEnum.create
                             ' In create mode the term is hidden when no record is loaded or the
                             ' record carries no term. In every other mode it is shown.
                             Return InvoiceTransID_AcademicYearTerm.HasValue
-                        Case TortenixEnums.PopupModeEnum.update
+                        Case TortenixCoreEnums.ViewModeEnum.update
                             Return True
-                        Case TortenixEnums.PopupModeEnum.view
+                        Case TortenixCoreEnums.ViewModeEnum.view
                             Return True
                         Case Else
                             Return True
@@ -878,11 +878,11 @@ Partial Public Class StudyMemberViewModel
             Select Case UserCodeCheckVisibility("InvoiceTransID_InvoiceType")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case TortenixEnums.PopupModeEnum.create
+                        Case TortenixCoreEnums.ViewModeEnum.create
                             Return True
-                        Case TortenixEnums.PopupModeEnum.update
+                        Case TortenixCoreEnums.ViewModeEnum.update
                             Return True
-                        Case TortenixEnums.PopupModeEnum.view
+                        Case TortenixCoreEnums.ViewModeEnum.view
                             Return True
                         Case Else
                             Return True
@@ -1046,13 +1046,13 @@ Partial Public Class StudyMemberViewModel
             Select Case UserCodeCheckVisibility("InvoiceTransID_PaymentSchedule")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case TortenixEnums.PopupModeEnum.create
+                        Case TortenixCoreEnums.ViewModeEnum.create
                             ' In create mode the field is hidden when there is no record or no
                             ' schedule. In every other mode it is shown.
                             Return InvoiceTransID_PaymentSchedule.HasValue
-                        Case TortenixEnums.PopupModeEnum.update
+                        Case TortenixCoreEnums.ViewModeEnum.update
                             Return True
-                        Case TortenixEnums.PopupModeEnum.view
+                        Case TortenixCoreEnums.ViewModeEnum.view
                             Return True
                         Case Else
                             Return True
@@ -1107,11 +1107,11 @@ Partial Public Class StudyMemberViewModel
             Select Case UserCodeCheckVisibility("InvoiceTransID_CreatedBy")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case TortenixEnums.PopupModeEnum.create
+                        Case TortenixCoreEnums.ViewModeEnum.create
                             Return True
-                        Case TortenixEnums.PopupModeEnum.update
+                        Case TortenixCoreEnums.ViewModeEnum.update
                             Return True
-                        Case TortenixEnums.PopupModeEnum.view
+                        Case TortenixCoreEnums.ViewModeEnum.view
                             Return True
                         Case Else
                             Return True

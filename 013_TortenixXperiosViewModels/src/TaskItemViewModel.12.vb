@@ -34,7 +34,7 @@ Partial Public Class TaskItemViewModel
                     ' For the archive flags both view-mode branches show the field, so with no
                     ' user setting an archive flag is always visible.
                     Select Case ViewMode
-                        Case ListModifyItemBaseViewModel.ViewModeEnum.List
+                        Case TortenixCoreEnums.ViewModeEnum.List
                             Return True
                         Case Else
                             Return True
@@ -102,7 +102,7 @@ Partial Public Class TaskItemViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case ListModifyItemBaseViewModel.ViewModeEnum.List
+                        Case TortenixCoreEnums.ViewModeEnum.List
                             Return True
                         Case Else
                             Return True
@@ -159,7 +159,7 @@ Partial Public Class TaskItemViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case ListModifyItemBaseViewModel.ViewModeEnum.List
+                        Case TortenixCoreEnums.ViewModeEnum.List
                             Return True
                         Case Else
                             Return True
@@ -215,7 +215,7 @@ Partial Public Class TaskItemViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case ListModifyItemBaseViewModel.ViewModeEnum.List
+                        Case TortenixCoreEnums.ViewModeEnum.List
                             Return True
                         Case Else
                             Return True
@@ -271,7 +271,7 @@ Partial Public Class TaskItemViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case ListModifyItemBaseViewModel.ViewModeEnum.List
+                        Case TortenixCoreEnums.ViewModeEnum.List
                             Return True
                         Case Else
                             Return True
@@ -327,7 +327,7 @@ Partial Public Class TaskItemViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case ListModifyItemBaseViewModel.ViewModeEnum.List
+                        Case TortenixCoreEnums.ViewModeEnum.List
                             Return True
                         Case Else
                             Return True
@@ -383,7 +383,7 @@ Partial Public Class TaskItemViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case ListModifyItemBaseViewModel.ViewModeEnum.List
+                        Case TortenixCoreEnums.ViewModeEnum.List
                             Return True
                         Case Else
                             Return True
@@ -439,7 +439,7 @@ Partial Public Class TaskItemViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case ListModifyItemBaseViewModel.ViewModeEnum.List
+                        Case TortenixCoreEnums.ViewModeEnum.List
                             Return True
                         Case Else
                             Return True
@@ -495,7 +495,7 @@ Partial Public Class TaskItemViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case ListModifyItemBaseViewModel.ViewModeEnum.List
+                        Case TortenixCoreEnums.ViewModeEnum.List
                             Return True
                         Case Else
                             Return True
@@ -559,7 +559,7 @@ Partial Public Class TaskItemViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case ListModifyItemBaseViewModel.ViewModeEnum.List
+                        Case TortenixCoreEnums.ViewModeEnum.List
                             ' In List mode with no user setting, an empty account number hides the
                             ' column. VB's string "=" treats Nothing as equal to "", so a missing
                             ' contact (Nothing) and a blank account number (for example "") both
@@ -620,7 +620,7 @@ Partial Public Class TaskItemViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case ListModifyItemBaseViewModel.ViewModeEnum.List
+                        Case TortenixCoreEnums.ViewModeEnum.List
                             ' A missing contact also yields 0, so in List mode "no contact" and
                             ' "customer number 0" look the same and both hide the field.
                             If AssignedToContactID_CustomerNo = 0 Then
@@ -682,7 +682,7 @@ Partial Public Class TaskItemViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case ListModifyItemBaseViewModel.ViewModeEnum.List
+                        Case TortenixCoreEnums.ViewModeEnum.List
                             ' Checks the nullable Guid for Nothing rather than a particular value,
                             ' so a contact with any area value shows here. Only a missing contact
                             ' or an unset area hides it in List mode.
@@ -739,7 +739,7 @@ Partial Public Class TaskItemViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case ListModifyItemBaseViewModel.ViewModeEnum.List
+                        Case TortenixCoreEnums.ViewModeEnum.List
                             ' Same Nothing check as SchoolArea; in List mode only a missing value
                             ' hides the centre area.
                             If AssignedToContactID_CentreArea Is Nothing Then
@@ -795,7 +795,7 @@ Partial Public Class TaskItemViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case ListModifyItemBaseViewModel.ViewModeEnum.List
+                        Case TortenixCoreEnums.ViewModeEnum.List
                             ' Same Nothing check as SchoolArea; in List mode only a missing value
                             ' hides the teacher area.
                             If AssignedToContactID_TeacherArea Is Nothing Then
@@ -854,7 +854,7 @@ Partial Public Class TaskItemViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case ListModifyItemBaseViewModel.ViewModeEnum.List
+                        Case TortenixCoreEnums.ViewModeEnum.List
                             ' Same "=" rule as the account number: Nothing and "" both count as
                             ' empty and hide the school name in List mode.
                             If AssignedToContactID_SchoolName = "" Then

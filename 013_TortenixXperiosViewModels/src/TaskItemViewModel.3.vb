@@ -301,7 +301,7 @@ Partial Public Class TaskItemViewModel
 	Public ReadOnly Property RaisedByContactID_ContactCategory As Integer
 		Get
 			' The designer shows the None category.
-			If Bootstrapper.IsDesignMode = True Then Return TortenixCoreEnums.ContactCategory_Enum.None
+			If Bootstrapper.IsDesignMode = True Then Return ContactModel.ContactCategoryEnum.None
             ' A missing contact gives Nothing, which converts to 0 for Integer.
             Return RaisedByContactID_ContactLK?.ContactCategory
         End Get
@@ -313,35 +313,35 @@ Partial Public Class TaskItemViewModel
 			' passed through XperiosLanguage.
 			If UserGetFormattedValue("RaisedByContactID_ContactCategory", fmtstring) = False Then
 				Select Case RaisedByContactID_ContactCategory
-					Case TortenixCoreEnums.ContactCategory_Enum.None
+					Case ContactModel.ContactCategoryEnum.None
 						fmtstring = "None"
-					Case TortenixCoreEnums.ContactCategory_Enum.User
+					Case ContactModel.ContactCategoryEnum.User
 						fmtstring = "User"
-					Case TortenixCoreEnums.ContactCategory_Enum.XperiosTeacher
+					Case ContactModel.ContactCategoryEnum.XperiosTeacher
 						fmtstring = "XperiosTeacher"
-					Case TortenixCoreEnums.ContactCategory_Enum.Prospect
+					Case ContactModel.ContactCategoryEnum.Prospect
 						fmtstring = "Prospect"
-					Case TortenixCoreEnums.ContactCategory_Enum.Centre
+					Case ContactModel.ContactCategoryEnum.Centre
 						fmtstring = "Centre"
-					Case TortenixCoreEnums.ContactCategory_Enum.Repairer
+					Case ContactModel.ContactCategoryEnum.Repairer
 						fmtstring = "Repairer"
-					Case TortenixCoreEnums.ContactCategory_Enum.Debtor
+					Case ContactModel.ContactCategoryEnum.Debtor
 						fmtstring = "Debtor"
-					Case TortenixCoreEnums.ContactCategory_Enum.ParentGuardian
+					Case ContactModel.ContactCategoryEnum.ParentGuardian
 						fmtstring = "ParentGuardian"
-					Case TortenixCoreEnums.ContactCategory_Enum.Teacher
+					Case ContactModel.ContactCategoryEnum.Teacher
 						fmtstring = "Teacher"
-					Case TortenixCoreEnums.ContactCategory_Enum.XperiosCustomer
+					Case ContactModel.ContactCategoryEnum.XperiosCustomer
 						fmtstring = "XperiosCustomer"
-					Case TortenixCoreEnums.ContactCategory_Enum.Creditor
+					Case ContactModel.ContactCategoryEnum.Creditor
 						fmtstring = "Crediror"
-					Case TortenixCoreEnums.ContactCategory_Enum.Pupil
+					Case ContactModel.ContactCategoryEnum.Pupil
 						fmtstring = "Pupil"
-					Case TortenixCoreEnums.ContactCategory_Enum.Booker
+					Case ContactModel.ContactCategoryEnum.Booker
 						fmtstring = "Booker"
-					Case TortenixCoreEnums.ContactCategory_Enum.School
+					Case ContactModel.ContactCategoryEnum.School
 						fmtstring = "School"
-					Case TortenixCoreEnums.ContactCategory_Enum.XperiosUser
+					Case ContactModel.ContactCategoryEnum.XperiosUser
 						fmtstring = "XperiosUser"
 					' Any value not listed here gives empty text, so a newly added enum member
 					' shows blank until a case is added for it.
@@ -372,7 +372,7 @@ Partial Public Class TaskItemViewModel
 
 					If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.LookupView Then
 						' In LookupView a None category is hidden, just like an empty text field.
-						Return If(RaisedByContactID_ContactCategory = TortenixCoreEnums.ContactCategory_Enum.None, False, True)
+						Return If(RaisedByContactID_ContactCategory = ContactModel.ContactCategoryEnum.None, False, True)
 					Else
 						Return True
 					End If

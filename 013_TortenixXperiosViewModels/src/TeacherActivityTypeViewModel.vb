@@ -127,7 +127,7 @@ Public Class TeacherActivityTypeViewModel
         Case CheckVisibilityEnum.Show : Return True
         Case CheckVisibilityEnum.Notspecified
           Select Case ViewMode
-            Case Enumerations.ViewModeEnum.Browse
+            Case TortenixCoreEnums.ViewModeEnum.Browse
               Select Case TeacherActivityCategory
                 Case 0 : Return False
                 Case Else : Return True
@@ -360,7 +360,7 @@ Public Class TeacherActivityTypeViewModel
         Case CheckVisibilityEnum.Show : Return True
         Case CheckVisibilityEnum.Notspecified
           Select Case ViewMode
-            Case Enumerations.ViewModeEnum.Browse
+            Case TortenixCoreEnums.ViewModeEnum.Browse
               ' In VB, Nothing = "" is True, so a null description is hidden in Browse as well.
               If TeacherActivityTypeDsc = "" Then Return False Else Return True
             Case Else

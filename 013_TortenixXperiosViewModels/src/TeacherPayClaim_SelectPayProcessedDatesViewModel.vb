@@ -146,7 +146,7 @@ Public Class TeacherPayClaim_SelectPayProcessedDatesViewModel
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
           ' In Basic view an empty date is hidden. In other views the field always shows.
-          If ViewMode = BaseViewModelModes.ViewModes.Basic Then
+          If ViewMode = TortenixCoreEnums.ViewModes.Basic Then
             If PayClaimProcessed Is Nothing Then
               Return False
             Else

@@ -95,7 +95,7 @@ Partial Public Class TeacherPayClaim_SelectProcessedClaimsViewModel
         Get
             ' A label from UserGetLabelDsc wins. Otherwise the language string keyed "FirstName"
             ' is used, falling back to "First Name" when no translation exists.
-            Dim Id = "" : If Not UserGetLabelDsc("FirstName", Id) Then Id = XperiosLanguage.GetLanguageString(ComponentId:="FirstName", DefaultString:="First Name")
+            Dim Id = "" : If Not UserGetLabelDsc("FirstName", Id) Then Id = XperiosLanguage.GetLanguageString("FirstName", "First Name")
             Return Id
         End Get
     End Property
@@ -137,7 +137,7 @@ Partial Public Class TeacherPayClaim_SelectProcessedClaimsViewModel
             ' Both Nothing and "" compare equal to "" in VB, so either one falls back to the
             ' language string keyed "FirstName_ToolTip".
             Dim Id = UserDefinedToolTip("FirstName")
-            If Id = "" Then Id = XperiosLanguage.GetLanguageString(ComponentId:="FirstName_ToolTip", DefaultString:="Enter First Name")
+            If Id = "" Then Id = XperiosLanguage.GetLanguageString("FirstName_ToolTip", "Enter First Name")
             Return Id
         End Get
     End Property
@@ -173,7 +173,7 @@ Partial Public Class TeacherPayClaim_SelectProcessedClaimsViewModel
 
     Public ReadOnly Property LastName_Label() As String
         Get
-            Dim Id = "" : If Not UserGetLabelDsc("LastName", Id) Then Id = XperiosLanguage.GetLanguageString(ComponentId:="LastName", DefaultString:="Last Name")
+            Dim Id = "" : If Not UserGetLabelDsc("LastName", Id) Then Id = XperiosLanguage.GetLanguageString("LastName", "Last Name")
             Return Id
         End Get
     End Property
@@ -209,7 +209,7 @@ Partial Public Class TeacherPayClaim_SelectProcessedClaimsViewModel
     Public ReadOnly Property LastName_ToolTip() As String
         Get
             Dim Id = UserDefinedToolTip("LastName")
-            If Id = "" Then Id = XperiosLanguage.GetLanguageString(ComponentId:="LastName_ToolTip", DefaultString:="Enter Last Name")
+            If Id = "" Then Id = XperiosLanguage.GetLanguageString("LastName_ToolTip", "Enter Last Name")
             Return Id
         End Get
     End Property
@@ -245,7 +245,7 @@ Partial Public Class TeacherPayClaim_SelectProcessedClaimsViewModel
 
     Public ReadOnly Property Mobile1_Label() As String
         Get
-            Dim Id = "" : If Not UserGetLabelDsc("Mobile1", Id) Then Id = XperiosLanguage.GetLanguageString(ComponentId:="Mobile1", DefaultString:="Mobile 1")
+            Dim Id = "" : If Not UserGetLabelDsc("Mobile1", Id) Then Id = XperiosLanguage.GetLanguageString("Mobile1", "Mobile 1")
             Return Id
         End Get
     End Property
@@ -280,7 +280,7 @@ Partial Public Class TeacherPayClaim_SelectProcessedClaimsViewModel
     Public ReadOnly Property Mobile1_ToolTip() As String
         Get
             Dim Id = UserDefinedToolTip("Mobile1")
-            If Id = "" Then Id = XperiosLanguage.GetLanguageString(ComponentId:="Mobile1_ToolTip", DefaultString:="Enter Mobile 1")
+            If Id = "" Then Id = XperiosLanguage.GetLanguageString("Mobile1_ToolTip", "Enter Mobile 1")
             Return Id
         End Get
     End Property
@@ -318,7 +318,7 @@ Partial Public Class TeacherPayClaim_SelectProcessedClaimsViewModel
         Get
             ' The default string matches the field name, so an untranslated label reads
             ' "NINumber".
-            Dim Id = "" : If Not UserGetLabelDsc("NINumber", Id) Then Id = XperiosLanguage.GetLanguageString(ComponentId:="NINumber", DefaultString:="NINumber")
+            Dim Id = "" : If Not UserGetLabelDsc("NINumber", Id) Then Id = XperiosLanguage.GetLanguageString("NINumber", "NINumber")
             Return Id
         End Get
     End Property
@@ -354,7 +354,7 @@ Partial Public Class TeacherPayClaim_SelectProcessedClaimsViewModel
     Public ReadOnly Property NINumber_ToolTip() As String
         Get
             Dim Id = UserDefinedToolTip("NINumber")
-            If Id = "" Then Id = XperiosLanguage.GetLanguageString(ComponentId:="NINumber_ToolTip", DefaultString:="Enter NINumber")
+            If Id = "" Then Id = XperiosLanguage.GetLanguageString("NINumber_ToolTip", "Enter NINumber")
             Return Id
         End Get
     End Property
@@ -404,7 +404,7 @@ Partial Public Class TeacherPayClaim_SelectProcessedClaimsViewModel
 
     Public ReadOnly Property PayAmount_Label() As String
         Get
-            Dim Id = "" : If Not UserGetLabelDsc("PayAmount", Id) Then Id = XperiosLanguage.GetLanguageString(ComponentId:="PayAmount", DefaultString:="Pay Amount")
+            Dim Id = "" : If Not UserGetLabelDsc("PayAmount", Id) Then Id = XperiosLanguage.GetLanguageString("PayAmount", "Pay Amount")
             Return Id
         End Get
     End Property
@@ -441,7 +441,7 @@ Partial Public Class TeacherPayClaim_SelectProcessedClaimsViewModel
     Public ReadOnly Property PayAmount_ToolTip() As String
         Get
             Dim Id = UserDefinedToolTip("PayAmount")
-            If Id = "" Then Id = XperiosLanguage.GetLanguageString(ComponentId:="PayAmount_ToolTip", DefaultString:="Enter Pay Amount")
+            If Id = "" Then Id = XperiosLanguage.GetLanguageString("PayAmount_ToolTip", "Enter Pay Amount")
             Return Id
         End Get
     End Property
@@ -477,7 +477,7 @@ Partial Public Class TeacherPayClaim_SelectProcessedClaimsViewModel
 
     Public ReadOnly Property PayReference_Label() As String
         Get
-            Dim Id = "" : If Not UserGetLabelDsc("PayReference", Id) Then Id = XperiosLanguage.GetLanguageString(ComponentId:="PayReference", DefaultString:="Pay Reference")
+            Dim Id = "" : If Not UserGetLabelDsc("PayReference", Id) Then Id = XperiosLanguage.GetLanguageString("PayReference", "Pay Reference")
             Return Id
         End Get
     End Property
@@ -512,7 +512,7 @@ Partial Public Class TeacherPayClaim_SelectProcessedClaimsViewModel
     Public ReadOnly Property PayReference_ToolTip() As String
         Get
             Dim Id = UserDefinedToolTip("PayReference")
-            If Id = "" Then Id = XperiosLanguage.GetLanguageString(ComponentId:="PayReference_ToolTip", DefaultString:="Enter Pay Reference")
+            If Id = "" Then Id = XperiosLanguage.GetLanguageString("PayReference_ToolTip", "Enter Pay Reference")
             Return Id
         End Get
     End Property
@@ -548,7 +548,7 @@ Partial Public Class TeacherPayClaim_SelectProcessedClaimsViewModel
 
     Public ReadOnly Property TeacherID_Label() As String
         Get
-            Dim Id = "" : If Not UserGetLabelDsc("TeacherID", Id) Then Id = XperiosLanguage.GetLanguageString(ComponentId:="TeacherID", DefaultString:="Teacher ID")
+            Dim Id = "" : If Not UserGetLabelDsc("TeacherID", Id) Then Id = XperiosLanguage.GetLanguageString("TeacherID", "Teacher ID")
             Return Id
         End Get
     End Property
@@ -577,7 +577,7 @@ Partial Public Class TeacherPayClaim_SelectProcessedClaimsViewModel
     Public ReadOnly Property TeacherID_ToolTip() As String
         Get
             Dim Id = UserDefinedToolTip("TeacherID")
-            If Id = "" Then Id = XperiosLanguage.GetLanguageString(ComponentId:="TeacherID_ToolTip", DefaultString:="Enter Teacher ID")
+            If Id = "" Then Id = XperiosLanguage.GetLanguageString("TeacherID_ToolTip", "Enter Teacher ID")
             Return Id
         End Get
     End Property
@@ -624,7 +624,7 @@ Partial Public Class TeacherPayClaim_SelectProcessedClaimsViewModel
 
     Public ReadOnly Property TravelAmount_Label() As String
         Get
-            Dim Id = "" : If Not UserGetLabelDsc("TravelAmount", Id) Then Id = XperiosLanguage.GetLanguageString(ComponentId:="TravelAmount", DefaultString:="Travel Amount")
+            Dim Id = "" : If Not UserGetLabelDsc("TravelAmount", Id) Then Id = XperiosLanguage.GetLanguageString("TravelAmount", "Travel Amount")
             Return Id
         End Get
     End Property
@@ -661,7 +661,7 @@ Partial Public Class TeacherPayClaim_SelectProcessedClaimsViewModel
     Public ReadOnly Property TravelAmount_ToolTip() As String
         Get
             Dim Id = UserDefinedToolTip("TravelAmount")
-            If Id = "" Then Id = XperiosLanguage.GetLanguageString(ComponentId:="TravelAmount_ToolTip", DefaultString:="Enter Travel Amount")
+            If Id = "" Then Id = XperiosLanguage.GetLanguageString("TravelAmount_ToolTip", "Enter Travel Amount")
             Return Id
         End Get
     End Property
@@ -697,7 +697,7 @@ Partial Public Class TeacherPayClaim_SelectProcessedClaimsViewModel
 
     Public ReadOnly Property WorkEmail_Label() As String
         Get
-            Dim Id = "" : If Not UserGetLabelDsc("WorkEmail", Id) Then Id = XperiosLanguage.GetLanguageString(ComponentId:="WorkEmail", DefaultString:="Work Email")
+            Dim Id = "" : If Not UserGetLabelDsc("WorkEmail", Id) Then Id = XperiosLanguage.GetLanguageString("WorkEmail", "Work Email")
             Return Id
         End Get
     End Property
@@ -733,7 +733,7 @@ Partial Public Class TeacherPayClaim_SelectProcessedClaimsViewModel
     Public ReadOnly Property WorkEmail_ToolTip() As String
         Get
             Dim Id = UserDefinedToolTip("WorkEmail")
-            If Id = "" Then Id = XperiosLanguage.GetLanguageString(ComponentId:="WorkEmail_ToolTip", DefaultString:="Enter Work Email")
+            If Id = "" Then Id = XperiosLanguage.GetLanguageString("WorkEmail_ToolTip", "Enter Work Email")
             Return Id
         End Get
     End Property

@@ -1521,7 +1521,7 @@ Partial Public Class TeacherQualificationViewModel
         ' YouthWorker bits gives "SchoolTeacher And Youth Worker", and a value of 0 gives an empty
         ' string. A member whose value is 0 can never pass its test, because any number And 0 is
         ' 0.
-        If (TeacherID_EWCRegistrationCategory And CInt(TortenixCoreEnums.EWCRegistrationCategoryEnum.None)) <> 0 Then
+        If (TeacherID_EWCRegistrationCategory And CInt(TeacherModel.EWCRegistrationCategoryEnum.None)) <> 0 Then
           ' The separator is added only when s already holds text, so the first matching category
           ' gets no leading " And ".
           If s <> "" Then
@@ -1529,79 +1529,79 @@ Partial Public Class TeacherQualificationViewModel
           End If
           s = s & "None"
         End If
-        If (TeacherID_EWCRegistrationCategory And CInt(TortenixCoreEnums.EWCRegistrationCategoryEnum.SchoolTeacher)) <> 0 Then
+        If (TeacherID_EWCRegistrationCategory And CInt(TeacherModel.EWCRegistrationCategoryEnum.SchoolTeacher)) <> 0 Then
           If s <> "" Then
             s = s & " And "
           End If
           s = s & "SchoolTeacher"
         End If
-        If (TeacherID_EWCRegistrationCategory And CInt(TortenixCoreEnums.EWCRegistrationCategoryEnum.IndependentSpecialPost16InstitutionLearningSupportWorker)) <> 0 Then
+        If (TeacherID_EWCRegistrationCategory And CInt(TeacherModel.EWCRegistrationCategoryEnum.IndependentSpecialPost16InstitutionLearningSupportWorker)) <> 0 Then
           If s <> "" Then
             s = s & " And "
           End If
           s = s & "Independent Special Post-16 Institution Learning Support Worker"
         End If
-        If (TeacherID_EWCRegistrationCategory And CInt(TortenixCoreEnums.EWCRegistrationCategoryEnum.YouthWorker)) <> 0 Then
+        If (TeacherID_EWCRegistrationCategory And CInt(TeacherModel.EWCRegistrationCategoryEnum.YouthWorker)) <> 0 Then
           If s <> "" Then
             s = s & " And "
           End If
           s = s & "Youth Worker"
         End If
-        If (TeacherID_EWCRegistrationCategory And CInt(TortenixCoreEnums.EWCRegistrationCategoryEnum.PrincipalsAndSeniorLeadersInFE)) <> 0 Then
+        If (TeacherID_EWCRegistrationCategory And CInt(TeacherModel.EWCRegistrationCategoryEnum.PrincipalsAndSeniorLeadersInFE)) <> 0 Then
           If s <> "" Then
             s = s & " And "
           End If
           s = s & "Principals and senior leaders in further education"
         End If
-        If (TeacherID_EWCRegistrationCategory And CInt(TortenixCoreEnums.EWCRegistrationCategoryEnum.IndependantSchoolTeacher)) <> 0 Then
+        If (TeacherID_EWCRegistrationCategory And CInt(TeacherModel.EWCRegistrationCategoryEnum.IndependantSchoolTeacher)) <> 0 Then
           If s <> "" Then
             s = s & " And "
           End If
           s = s & "IndependantSchoolTeacher"
         End If
-        If (TeacherID_EWCRegistrationCategory And CInt(TortenixCoreEnums.EWCRegistrationCategoryEnum.FELearningSupportWorker)) <> 0 Then
+        If (TeacherID_EWCRegistrationCategory And CInt(TeacherModel.EWCRegistrationCategoryEnum.FELearningSupportWorker)) <> 0 Then
           If s <> "" Then
             s = s & " And "
           End If
           s = s & "FE Learning Support Worker"
         End If
-        If (TeacherID_EWCRegistrationCategory And CInt(TortenixCoreEnums.EWCRegistrationCategoryEnum.SchoolLearningSupportWorker)) <> 0 Then
+        If (TeacherID_EWCRegistrationCategory And CInt(TeacherModel.EWCRegistrationCategoryEnum.SchoolLearningSupportWorker)) <> 0 Then
           If s <> "" Then
             s = s & " And "
           End If
           s = s & "School Learning Support Worker"
         End If
-        If (TeacherID_EWCRegistrationCategory And CInt(TortenixCoreEnums.EWCRegistrationCategoryEnum.AdultLearningPractitioners)) <> 0 Then
+        If (TeacherID_EWCRegistrationCategory And CInt(TeacherModel.EWCRegistrationCategoryEnum.AdultLearningPractitioners)) <> 0 Then
           If s <> "" Then
             s = s & " And "
           End If
           s = s & "Adult learning practitioners"
         End If
-        If (TeacherID_EWCRegistrationCategory And CInt(TortenixCoreEnums.EWCRegistrationCategoryEnum.IndependentSpecialPost16InstitutionTeacher)) <> 0 Then
+        If (TeacherID_EWCRegistrationCategory And CInt(TeacherModel.EWCRegistrationCategoryEnum.IndependentSpecialPost16InstitutionTeacher)) <> 0 Then
           If s <> "" Then
             s = s & " And "
           End If
           s = s & "Independent Special Post-16 Institution Teacher"
         End If
-        If (TeacherID_EWCRegistrationCategory And CInt(TortenixCoreEnums.EWCRegistrationCategoryEnum.YouthSupportWorker)) <> 0 Then
+        If (TeacherID_EWCRegistrationCategory And CInt(TeacherModel.EWCRegistrationCategoryEnum.YouthSupportWorker)) <> 0 Then
           If s <> "" Then
             s = s & " And "
           End If
           s = s & "Youth Support Worker"
         End If
-        If (TeacherID_EWCRegistrationCategory And CInt(TortenixCoreEnums.EWCRegistrationCategoryEnum.IndependentSchoolLearningSupportWorker)) <> 0 Then
+        If (TeacherID_EWCRegistrationCategory And CInt(TeacherModel.EWCRegistrationCategoryEnum.IndependentSchoolLearningSupportWorker)) <> 0 Then
           If s <> "" Then
             s = s & " And "
           End If
           s = s & "Independent School Learning Support Worker"
         End If
-        If (TeacherID_EWCRegistrationCategory And CInt(TortenixCoreEnums.EWCRegistrationCategoryEnum.WorkBasedLearningPractitioner)) <> 0 Then
+        If (TeacherID_EWCRegistrationCategory And CInt(TeacherModel.EWCRegistrationCategoryEnum.WorkBasedLearningPractitioner)) <> 0 Then
           If s <> "" Then
             s = s & " And "
           End If
           s = s & "Work Based Learning Practitioner"
         End If
-        If (TeacherID_EWCRegistrationCategory And CInt(TortenixCoreEnums.EWCRegistrationCategoryEnum.FETeacher)) <> 0 Then
+        If (TeacherID_EWCRegistrationCategory And CInt(TeacherModel.EWCRegistrationCategoryEnum.FETeacher)) <> 0 Then
           If s <> "" Then
             s = s & " And "
           End If

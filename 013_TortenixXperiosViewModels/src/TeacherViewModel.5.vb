@@ -95,7 +95,7 @@ Partial Public Class TeacherViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Core.DataEnums.ViewModeEnum.View Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' In Visual Basic, comparing Nothing with "" gives True. In View mode a
                         ' missing value is therefore hidden just like an empty one.
                         If TravelBase = "" Then
@@ -169,7 +169,7 @@ Partial Public Class TeacherViewModel
                     ' Both ViewMode branches are empty, so Notspecified shows the field in every
                     ' mode.
                     Select Case ViewMode
-                        Case Core.DataEnums.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                         Case Else
                     End Select
                     Return True
@@ -232,7 +232,7 @@ Partial Public Class TeacherViewModel
                     ' Both ViewMode branches are empty, so Notspecified shows the field in every
                     ' mode.
                     Select Case ViewMode
-                        Case Core.DataEnums.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                         Case Else
                     End Select
                     Return True
@@ -667,7 +667,7 @@ Partial Public Class TeacherViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Core.DataEnums.ViewModeEnum.View Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         If Area_AreaDsc = "" Then
                             Return False
                         Else
@@ -703,7 +703,7 @@ Partial Public Class TeacherViewModel
                     ' Both ViewMode branches are empty, so Notspecified shows the archive field in
                     ' every mode.
                     Select Case ViewMode
-                        Case Core.DataEnums.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                         Case Else
                     End Select
                     Return True
@@ -741,7 +741,7 @@ Partial Public Class TeacherViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Core.DataEnums.ViewModeEnum.View Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         If Faculty_FacultyDsc = "" Then
                             Return False
                         Else
@@ -784,7 +784,7 @@ Partial Public Class TeacherViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Core.DataEnums.ViewModeEnum.View Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' A Guid? has no empty text form, so View mode hides this field only when
                         ' the value is Nothing.
                         If Faculty_Manager Is Nothing Then
@@ -820,7 +820,7 @@ Partial Public Class TeacherViewModel
                     ' Both ViewMode branches are empty, so Notspecified shows the archive field in
                     ' every mode.
                     Select Case ViewMode
-                        Case Core.DataEnums.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                         Case Else
                     End Select
                     Return True
@@ -856,7 +856,7 @@ Partial Public Class TeacherViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Core.DataEnums.ViewModeEnum.View Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         If JobRole_JobRoleDsc = "" Then
                             Return False
                         Else
@@ -890,7 +890,7 @@ Partial Public Class TeacherViewModel
                     ' Both ViewMode branches are empty, so Notspecified shows the archive field in
                     ' every mode.
                     Select Case ViewMode
-                        Case Core.DataEnums.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                         Case Else
                     End Select
                     Return True
@@ -944,7 +944,7 @@ Partial Public Class TeacherViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Core.DataEnums.ViewModeEnum.View Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' Dates have no empty string, so View mode hides the field only when the
                         ' line manager's start date is Nothing.
                         If LineManager_DateStarted Is Nothing Then

@@ -136,11 +136,11 @@ Public Class Teacher_SelectTeacherDBSInfoViewModel
                 ' text and date fields below instead hide in View mode when blank.
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case UpdateableViewModelBase.enumViewMode.View
+                        Case TortenixCoreEnums.enumViewMode.View
                             Return True
-                        Case UpdateableViewModelBase.enumViewMode.Edit
+                        Case TortenixCoreEnums.enumViewMode.Edit
                             Return True
-                        Case UpdateableViewModelBase.enumViewMode.AddNew
+                        Case TortenixCoreEnums.enumViewMode.AddNew
                             Return True
                     End Select
                     ' Reached only for a ViewMode value not listed above; such modes show the
@@ -231,7 +231,7 @@ Public Class Teacher_SelectTeacherDBSInfoViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case UpdateableViewModelBase.enumViewMode.View
+                        Case TortenixCoreEnums.enumViewMode.View
                             ' "=" treats Nothing and "" alike, so a missing name and an empty
                             ' name both hide the field in View mode.
                             If Me.ContactName = "" Then
@@ -239,9 +239,9 @@ Public Class Teacher_SelectTeacherDBSInfoViewModel
                             Else
                                 Return True
                             End If
-                        Case UpdateableViewModelBase.enumViewMode.Edit
+                        Case TortenixCoreEnums.enumViewMode.Edit
                             Return True
-                        Case UpdateableViewModelBase.enumViewMode.AddNew
+                        Case TortenixCoreEnums.enumViewMode.AddNew
                             Return True
                     End Select
                     Return True
@@ -378,7 +378,7 @@ Public Class Teacher_SelectTeacherDBSInfoViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case UpdateableViewModelBase.enumViewMode.View
+                        Case TortenixCoreEnums.enumViewMode.View
                             ' A date field hides in View mode only when no date is set. In
                             ' Edit and AddNew it stays visible so a date can be entered.
                             If Me.DBSCheck Is Nothing Then
@@ -386,9 +386,9 @@ Public Class Teacher_SelectTeacherDBSInfoViewModel
                             Else
                                 Return True
                             End If
-                        Case UpdateableViewModelBase.enumViewMode.Edit
+                        Case TortenixCoreEnums.enumViewMode.Edit
                             Return True
-                        Case UpdateableViewModelBase.enumViewMode.AddNew
+                        Case TortenixCoreEnums.enumViewMode.AddNew
                             Return True
                     End Select
                     Return True
@@ -463,16 +463,16 @@ Public Class Teacher_SelectTeacherDBSInfoViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case UpdateableViewModelBase.enumViewMode.View
+                        Case TortenixCoreEnums.enumViewMode.View
                             ' Notes that are Nothing or "" hide the field in View mode.
                             If Me.DBSCheckNotes = "" Then
                                 Return False
                             Else
                                 Return True
                             End If
-                        Case UpdateableViewModelBase.enumViewMode.Edit
+                        Case TortenixCoreEnums.enumViewMode.Edit
                             Return True
-                        Case UpdateableViewModelBase.enumViewMode.AddNew
+                        Case TortenixCoreEnums.enumViewMode.AddNew
                             Return True
                     End Select
                     Return True
@@ -546,15 +546,15 @@ Public Class Teacher_SelectTeacherDBSInfoViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case UpdateableViewModelBase.enumViewMode.View
+                        Case TortenixCoreEnums.enumViewMode.View
                             If Me.DBSCheckRef = "" Then
                                 Return False
                             Else
                                 Return True
                             End If
-                        Case UpdateableViewModelBase.enumViewMode.Edit
+                        Case TortenixCoreEnums.enumViewMode.Edit
                             Return True
-                        Case UpdateableViewModelBase.enumViewMode.AddNew
+                        Case TortenixCoreEnums.enumViewMode.AddNew
                             Return True
                     End Select
                     Return True
@@ -671,15 +671,15 @@ Public Class Teacher_SelectTeacherDBSInfoViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case UpdateableViewModelBase.enumViewMode.View
+                        Case TortenixCoreEnums.enumViewMode.View
                             If Me.DBSCheckSubmit Is Nothing Then
                                 Return False
                             Else
                                 Return True
                             End If
-                        Case UpdateableViewModelBase.enumViewMode.Edit
+                        Case TortenixCoreEnums.enumViewMode.Edit
                             Return True
-                        Case UpdateableViewModelBase.enumViewMode.AddNew
+                        Case TortenixCoreEnums.enumViewMode.AddNew
                             Return True
                     End Select
                     Return True
@@ -793,15 +793,15 @@ Public Class Teacher_SelectTeacherDBSInfoViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case UpdateableViewModelBase.enumViewMode.View
+                        Case TortenixCoreEnums.enumViewMode.View
                             If Me.DBSFormReturnedFromContactDate Is Nothing Then
                                 Return False
                             Else
                                 Return True
                             End If
-                        Case UpdateableViewModelBase.enumViewMode.Edit
+                        Case TortenixCoreEnums.enumViewMode.Edit
                             Return True
-                        Case UpdateableViewModelBase.enumViewMode.AddNew
+                        Case TortenixCoreEnums.enumViewMode.AddNew
                             Return True
                     End Select
                     Return True
@@ -915,15 +915,15 @@ Public Class Teacher_SelectTeacherDBSInfoViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case UpdateableViewModelBase.enumViewMode.View
+                        Case TortenixCoreEnums.enumViewMode.View
                             If Me.DBSFormSentToContactDate Is Nothing Then
                                 Return False
                             Else
                                 Return True
                             End If
-                        Case UpdateableViewModelBase.enumViewMode.Edit
+                        Case TortenixCoreEnums.enumViewMode.Edit
                             Return True
-                        Case UpdateableViewModelBase.enumViewMode.AddNew
+                        Case TortenixCoreEnums.enumViewMode.AddNew
                             Return True
                     End Select
                     Return True
@@ -998,15 +998,15 @@ Public Class Teacher_SelectTeacherDBSInfoViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case UpdateableViewModelBase.enumViewMode.View
+                        Case TortenixCoreEnums.enumViewMode.View
                             If Me.DfEENo = "" Then
                                 Return False
                             Else
                                 Return True
                             End If
-                        Case UpdateableViewModelBase.enumViewMode.Edit
+                        Case TortenixCoreEnums.enumViewMode.Edit
                             Return True
-                        Case UpdateableViewModelBase.enumViewMode.AddNew
+                        Case TortenixCoreEnums.enumViewMode.AddNew
                             Return True
                     End Select
                     Return True
@@ -1080,15 +1080,15 @@ Public Class Teacher_SelectTeacherDBSInfoViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case UpdateableViewModelBase.enumViewMode.View
+                        Case TortenixCoreEnums.enumViewMode.View
                             If Me.FirstName = "" Then
                                 Return False
                             Else
                                 Return True
                             End If
-                        Case UpdateableViewModelBase.enumViewMode.Edit
+                        Case TortenixCoreEnums.enumViewMode.Edit
                             Return True
-                        Case UpdateableViewModelBase.enumViewMode.AddNew
+                        Case TortenixCoreEnums.enumViewMode.AddNew
                             Return True
                     End Select
                     Return True
@@ -1162,15 +1162,15 @@ Public Class Teacher_SelectTeacherDBSInfoViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case UpdateableViewModelBase.enumViewMode.View
+                        Case TortenixCoreEnums.enumViewMode.View
                             If Me.LastName = "" Then
                                 Return False
                             Else
                                 Return True
                             End If
-                        Case UpdateableViewModelBase.enumViewMode.Edit
+                        Case TortenixCoreEnums.enumViewMode.Edit
                             Return True
-                        Case UpdateableViewModelBase.enumViewMode.AddNew
+                        Case TortenixCoreEnums.enumViewMode.AddNew
                             Return True
                     End Select
                     Return True
@@ -1245,15 +1245,15 @@ Public Class Teacher_SelectTeacherDBSInfoViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case UpdateableViewModelBase.enumViewMode.View
+                        Case TortenixCoreEnums.enumViewMode.View
                             If Me.Mobile1 = "" Then
                                 Return False
                             Else
                                 Return True
                             End If
-                        Case UpdateableViewModelBase.enumViewMode.Edit
+                        Case TortenixCoreEnums.enumViewMode.Edit
                             Return True
-                        Case UpdateableViewModelBase.enumViewMode.AddNew
+                        Case TortenixCoreEnums.enumViewMode.AddNew
                             Return True
                     End Select
                     Return True
@@ -1367,15 +1367,15 @@ Public Class Teacher_SelectTeacherDBSInfoViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case UpdateableViewModelBase.enumViewMode.View
+                        Case TortenixCoreEnums.enumViewMode.View
                             If Me.SafeguardingTraining Is Nothing Then
                                 Return False
                             Else
                                 Return True
                             End If
-                        Case UpdateableViewModelBase.enumViewMode.Edit
+                        Case TortenixCoreEnums.enumViewMode.Edit
                             Return True
-                        Case UpdateableViewModelBase.enumViewMode.AddNew
+                        Case TortenixCoreEnums.enumViewMode.AddNew
                             Return True
                     End Select
                     Return True
@@ -1472,7 +1472,7 @@ Public Class Teacher_SelectTeacherDBSInfoViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case UpdateableViewModelBase.enumViewMode.View
+                        Case TortenixCoreEnums.enumViewMode.View
                             ' A nullable Guid with no value hides the field in View mode, like
                             ' the date fields.
                             If Me.ZendevioContactID Is Nothing Then
@@ -1480,9 +1480,9 @@ Public Class Teacher_SelectTeacherDBSInfoViewModel
                             Else
                                 Return True
                             End If
-                        Case UpdateableViewModelBase.enumViewMode.Edit
+                        Case TortenixCoreEnums.enumViewMode.Edit
                             Return True
-                        Case UpdateableViewModelBase.enumViewMode.AddNew
+                        Case TortenixCoreEnums.enumViewMode.AddNew
                             Return True
                     End Select
                     Return True
@@ -1557,15 +1557,15 @@ Public Class Teacher_SelectTeacherDBSInfoViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case UpdateableViewModelBase.enumViewMode.View
+                        Case TortenixCoreEnums.enumViewMode.View
                             If Me.WorkEmail = "" Then
                                 Return False
                             Else
                                 Return True
                             End If
-                        Case UpdateableViewModelBase.enumViewMode.Edit
+                        Case TortenixCoreEnums.enumViewMode.Edit
                             Return True
-                        Case UpdateableViewModelBase.enumViewMode.AddNew
+                        Case TortenixCoreEnums.enumViewMode.AddNew
                             Return True
                     End Select
                     Return True

@@ -79,7 +79,7 @@ Public Class TranslationViewModel
 
                     Select Case ViewMode
 
-                        Case XperiosEnums.ViewModeEnum.ShowData
+                        Case TortenixCoreEnums.ViewModeEnum.ShowData
                             ' In ShowData mode an empty field is hidden. In Visual Basic,
                             ' Nothing compares equal to "", so an unset value is hidden as
                             ' well.
@@ -241,7 +241,7 @@ Public Class TranslationViewModel
 
                     Select Case ViewMode
 
-                        Case XperiosEnums.ViewModeEnum.ShowData
+                        Case TortenixCoreEnums.ViewModeEnum.ShowData
                             If TranslationDsc = "" Then Return False Else Return True
                         Case Else
                             Return True
@@ -320,7 +320,7 @@ Public Class TranslationViewModel
 
                     Select Case ViewMode
 
-                        Case XperiosEnums.ViewModeEnum.ShowData
+                        Case TortenixCoreEnums.ViewModeEnum.ShowData
                             If TranslationKey = "" Then Return False Else Return True
                         Case Else
                             Return True

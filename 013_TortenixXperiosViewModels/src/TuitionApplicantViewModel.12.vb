@@ -131,7 +131,7 @@ Public Partial Class TuitionApplicantViewModel
                     Select Case Me.ViewMode
                         ' Only the read-only mode tests for an empty value. Other view modes show
                         ' the field even when it is empty.
-                        Case BaseView.ViewModeEnum.ViewMode
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
                             ' VB's = treats a Nothing string as equal to "", so this hides the row
                             ' both when the contact has no name and when Booker_BookerLK has not
                             ' been loaded.
@@ -223,10 +223,10 @@ Public Partial Class TuitionApplicantViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case BaseView.ViewModeEnum.ViewMode
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
                             ' The Integer value is compared with the enum. A category of NotSet
                             ' counts as empty, so read-only view hides it like a blank text field.
-                            If Me.Booker_ContactCategory = TortenixCoreEnums.ContactCategoryEnum.NotSet Then Return False Else Return True
+                            If Me.Booker_ContactCategory = ContactModel.ContactCategoryEnum.NotSet Then Return False Else Return True
                         Case Else
                             Return True
                     End Select
@@ -265,7 +265,7 @@ Public Partial Class TuitionApplicantViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case BaseView.ViewModeEnum.ViewMode
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
                             If Me.Booker_Title = "" Then Return False Else Return True
                         Case Else
                             Return True
@@ -305,7 +305,7 @@ Public Partial Class TuitionApplicantViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case BaseView.ViewModeEnum.ViewMode
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
                             ' A missing first name, whether "" or Nothing, hides the row in
                             ' read-only view.
                             If Me.Booker_FirstName = "" Then Return False Else Return True
@@ -347,7 +347,7 @@ Public Partial Class TuitionApplicantViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case BaseView.ViewModeEnum.ViewMode
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
                             If Me.Booker_LastName = "" Then Return False Else Return True
                         Case Else
                             Return True
@@ -387,7 +387,7 @@ Public Partial Class TuitionApplicantViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case BaseView.ViewModeEnum.ViewMode
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
                             If Me.Booker_AddressLine1 = "" Then Return False Else Return True
                         Case Else
                             Return True
@@ -427,7 +427,7 @@ Public Partial Class TuitionApplicantViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case BaseView.ViewModeEnum.ViewMode
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
                             If Me.Booker_AddressLine2 = "" Then Return False Else Return True
                         Case Else
                             Return True
@@ -467,7 +467,7 @@ Public Partial Class TuitionApplicantViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case BaseView.ViewModeEnum.ViewMode
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
                             ' An empty town hides the row in read-only view. Nothing counts as
                             ' empty through VB's = comparison.
                             If Me.Booker_Town = "" Then Return False Else Return True
@@ -509,7 +509,7 @@ Public Partial Class TuitionApplicantViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case BaseView.ViewModeEnum.ViewMode
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
                             If Me.Booker_County = "" Then Return False Else Return True
                         Case Else
                             Return True
@@ -549,7 +549,7 @@ Public Partial Class TuitionApplicantViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case BaseView.ViewModeEnum.ViewMode
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
                             ' The same empty rule as the other address parts, so a blank post code
                             ' leaves no empty row in read-only view.
                             If Me.Booker_PostCode = "" Then Return False Else Return True
@@ -591,7 +591,7 @@ Public Partial Class TuitionApplicantViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case BaseView.ViewModeEnum.ViewMode
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
                             ' A booker with no email on record hides this row in read-only view.
                             ' Other view modes still show the empty field.
                             If Me.Booker_Email = "" Then Return False Else Return True
@@ -633,7 +633,7 @@ Public Partial Class TuitionApplicantViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case BaseView.ViewModeEnum.ViewMode
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
                             ' An empty Mobile1 hides the row in read-only view. Other view modes
                             ' show it.
                             If Me.Booker_Mobile1 = "" Then Return False Else Return True
@@ -677,7 +677,7 @@ Public Partial Class TuitionApplicantViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case BaseView.ViewModeEnum.ViewMode
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
                             ' An empty LandLine1 hides the row in read-only view. Other view modes
                             ' show it.
                             If Me.Booker_LandLine1 = "" Then Return False Else Return True
@@ -727,7 +727,7 @@ Public Partial Class TuitionApplicantViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case BaseView.ViewModeEnum.ViewMode
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
                             ' A Guid has no blank text form, so here a missing value (HasValue
                             ' False) is the empty case.
                             If Me.Booker_ZendevioContactID.HasValue = False Then Return False Else Return True
@@ -855,7 +855,7 @@ Public Partial Class TuitionApplicantViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case BaseView.ViewModeEnum.ViewMode
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
                             ' Nothing = "" is True in VB, so a missing first bursary hides this
                             ' row in read-only view.
                             If Me.Bursary1_BursaryDsc = "" Then Return False Else Return True
@@ -929,7 +929,7 @@ Public Partial Class TuitionApplicantViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case BaseView.ViewModeEnum.ViewMode
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
                             ' Same empty rule as the first bursary: Nothing or "" hides it in
                             ' read-only view.
                             If Me.Bursary2_BursaryDsc = "" Then Return False Else Return True

@@ -37,11 +37,11 @@ Partial Public Class TuitionApplicantViewModel
                     ' any other mode it shows regardless of content. For example, a blank UPID is
                     ' hidden when viewing but shown when adding.
                     Select Case ViewMode
-                        Case XperiosModelEnums.WebModuleViewMode.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             ' VB's "=" string comparison treats Nothing as equal to "". So a
                             ' missing pupil record and an empty UPID both hide the field.
                             If PupilID_UPID = "" Then Return False Else Return True
-                        Case XperiosModelEnums.WebModuleViewMode.Add
+                        Case TortenixCoreEnums.ViewModeEnum.Add
                             Return True
                         Case Else
                             Return True
@@ -89,9 +89,9 @@ Partial Public Class TuitionApplicantViewModel
                     ' text, number and ID fields. In View mode the flag shows whether it is True
                     ' or False. LookedAfterChild, Adult and YoungCarer follow the same rule.
                     Select Case ViewMode
-                        Case XperiosModelEnums.WebModuleViewMode.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             Return True
-                        Case XperiosModelEnums.WebModuleViewMode.Add
+                        Case TortenixCoreEnums.ViewModeEnum.Add
                             Return True
                         Case Else
                             Return True
@@ -130,9 +130,9 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case XperiosModelEnums.WebModuleViewMode.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             Return True
-                        Case XperiosModelEnums.WebModuleViewMode.Add
+                        Case TortenixCoreEnums.ViewModeEnum.Add
                             Return True
                         Case Else
                             Return True
@@ -171,9 +171,9 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case XperiosModelEnums.WebModuleViewMode.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             Return True
-                        Case XperiosModelEnums.WebModuleViewMode.Add
+                        Case TortenixCoreEnums.ViewModeEnum.Add
                             Return True
                         Case Else
                             Return True
@@ -220,11 +220,11 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case XperiosModelEnums.WebModuleViewMode.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             ' Nothing and "" compare equal here, so a missing record, an unset
                             ' note and a blank note all hide the field when viewing.
                             If PupilID_DisabilityNote = "" Then Return False Else Return True
-                        Case XperiosModelEnums.WebModuleViewMode.Add
+                        Case TortenixCoreEnums.ViewModeEnum.Add
                             Return True
                         Case Else
                             Return True
@@ -267,11 +267,11 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case XperiosModelEnums.WebModuleViewMode.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             ' Only Nothing counts as empty. Any Guid that is present shows the
                             ' field, whatever its value.
                             If PupilID_Disability1 Is Nothing Then Return False Else Return True
-                        Case XperiosModelEnums.WebModuleViewMode.Add
+                        Case TortenixCoreEnums.ViewModeEnum.Add
                             Return True
                         Case Else
                             Return True
@@ -315,9 +315,9 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case XperiosModelEnums.WebModuleViewMode.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             If PupilID_Disability2 Is Nothing Then Return False Else Return True
-                        Case XperiosModelEnums.WebModuleViewMode.Add
+                        Case TortenixCoreEnums.ViewModeEnum.Add
                             Return True
                         Case Else
                             Return True
@@ -356,9 +356,9 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case XperiosModelEnums.WebModuleViewMode.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             If PupilID_Disability3 Is Nothing Then Return False Else Return True
-                        Case XperiosModelEnums.WebModuleViewMode.Add
+                        Case TortenixCoreEnums.ViewModeEnum.Add
                             Return True
                         Case Else
                             Return True
@@ -397,9 +397,9 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case XperiosModelEnums.WebModuleViewMode.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             If PupilID_Disability4 Is Nothing Then Return False Else Return True
-                        Case XperiosModelEnums.WebModuleViewMode.Add
+                        Case TortenixCoreEnums.ViewModeEnum.Add
                             Return True
                         Case Else
                             Return True
@@ -438,9 +438,9 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case XperiosModelEnums.WebModuleViewMode.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             If PupilID_Disability5 Is Nothing Then Return False Else Return True
-                        Case XperiosModelEnums.WebModuleViewMode.Add
+                        Case TortenixCoreEnums.ViewModeEnum.Add
                             Return True
                         Case Else
                             Return True
@@ -479,9 +479,9 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case XperiosModelEnums.WebModuleViewMode.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             If PupilID_Disability6 Is Nothing Then Return False Else Return True
-                        Case XperiosModelEnums.WebModuleViewMode.Add
+                        Case TortenixCoreEnums.ViewModeEnum.Add
                             Return True
                         Case Else
                             Return True
@@ -520,9 +520,9 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case XperiosModelEnums.WebModuleViewMode.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             If PupilID_Disability7 Is Nothing Then Return False Else Return True
-                        Case XperiosModelEnums.WebModuleViewMode.Add
+                        Case TortenixCoreEnums.ViewModeEnum.Add
                             Return True
                         Case Else
                             Return True
@@ -561,9 +561,9 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case XperiosModelEnums.WebModuleViewMode.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             If PupilID_Disability8 Is Nothing Then Return False Else Return True
-                        Case XperiosModelEnums.WebModuleViewMode.Add
+                        Case TortenixCoreEnums.ViewModeEnum.Add
                             Return True
                         Case Else
                             Return True
@@ -605,12 +605,12 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case XperiosModelEnums.WebModuleViewMode.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             ' Zero stands in for "empty" in this test. An offset of 0 hides the
                             ' field when viewing, exactly as a missing record does, while an
                             ' offset of -1 or 2 shows it.
                             If PupilID_SchoolYearOffset = 0 Then Return False Else Return True
-                        Case XperiosModelEnums.WebModuleViewMode.Add
+                        Case TortenixCoreEnums.ViewModeEnum.Add
                             Return True
                         Case Else
                             Return True
@@ -678,12 +678,12 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case XperiosModelEnums.WebModuleViewMode.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             ' The raw code is tested, not the formatted text. An unrecognised code
                             ' such as "X" is non-empty, so it still shows the field, even though
                             ' its formatted text is "".
                             If PupilID_BeenInCare = "" Then Return False Else Return True
-                        Case XperiosModelEnums.WebModuleViewMode.Add
+                        Case TortenixCoreEnums.ViewModeEnum.Add
                             Return True
                         Case Else
                             Return True
@@ -775,11 +775,11 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case XperiosModelEnums.WebModuleViewMode.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             ' Nothing and "" both hide the field when viewing. A value of only
                             ' spaces is not "" and still shows.
                             If PupilID_TimeInCare = "" Then Return False Else Return True
-                        Case XperiosModelEnums.WebModuleViewMode.Add
+                        Case TortenixCoreEnums.ViewModeEnum.Add
                             Return True
                         Case Else
                             Return True
@@ -820,11 +820,11 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case XperiosModelEnums.WebModuleViewMode.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             ' As with the other Boolean flags, False is a real answer here, so the
                             ' flag shows in View mode whatever its value.
                             Return True
-                        Case XperiosModelEnums.WebModuleViewMode.Add
+                        Case TortenixCoreEnums.ViewModeEnum.Add
                             Return True
                         Case Else
                             Return True
@@ -868,11 +868,11 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case XperiosModelEnums.WebModuleViewMode.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             ' Only Nothing hides the field when viewing. Any linked contact ID
                             ' shows it.
                             If PupilID_Contact1ID Is Nothing Then Return False Else Return True
-                        Case XperiosModelEnums.WebModuleViewMode.Add
+                        Case TortenixCoreEnums.ViewModeEnum.Add
                             Return True
                         Case Else
                             Return True
@@ -915,11 +915,11 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case XperiosModelEnums.WebModuleViewMode.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             ' Each contact slot decides its own visibility. An empty first slot
                             ' does not hide the second.
                             If PupilID_Contact2ID Is Nothing Then Return False Else Return True
-                        Case XperiosModelEnums.WebModuleViewMode.Add
+                        Case TortenixCoreEnums.ViewModeEnum.Add
                             Return True
                         Case Else
                             Return True

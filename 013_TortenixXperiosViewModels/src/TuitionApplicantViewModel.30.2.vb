@@ -68,6 +68,8 @@ Partial Public Class TuitionApplicantViewModel
         End Get
     End Property
 
+    Private m_ProspectusItem_ProspectusItemLK As LKProspectusItemViewModel
+
     ''' <summary>
     ''' Resolves the lookup entry for the ProspectusItem ID. The setter also updates that ID and
     ''' flags the change.

@@ -528,7 +528,7 @@ Partial Public Class TuitionApplicantViewModel
             If Bootstrapper.IsDesignMode = True Then
                 ' Design mode returns None, so the read-only rule below hides the field whenever
                 ' the view is read-only.
-                Return TortenixCoreEnums.EWCRegistrationCategoryEnum.None
+                Return TeacherModel.EWCRegistrationCategoryEnum.None
             Else
                 Dim VMOwner = TeacherID_TeacherLK
                 ' Nothing converted to Integer is 0, so a missing teacher yields 0 here rather
@@ -551,62 +551,62 @@ Partial Public Class TuitionApplicantViewModel
                 ' both the SchoolTeacher and YouthWorker bits set reads "SchoolTeacher And Youth
                 ' Worker". These names are literal English text and are not passed through
                 ' XperiosLanguage.
-                If TeacherID_EWCRegistrationCategory And TortenixCoreEnums.EWCRegistrationCategoryEnum.None Then
+                If TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.None Then
                     ' " And " is added only when Value already holds a name. A single category
                     ' therefore has no separator, and a value with no tested bit set stays an
                     ' empty string.
                     If Value <> "" Then Value &= " And "
                     Value &= "None"
                 End If
-                If TeacherID_EWCRegistrationCategory And TortenixCoreEnums.EWCRegistrationCategoryEnum.SchoolTeacher Then
+                If TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.SchoolTeacher Then
                     If Value <> "" Then Value &= " And "
                     Value &= "SchoolTeacher"
                 End If
-                If TeacherID_EWCRegistrationCategory And TortenixCoreEnums.EWCRegistrationCategoryEnum.IndependentSpecialPost16InstitutionLearningSupportWorker Then
+                If TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.IndependentSpecialPost16InstitutionLearningSupportWorker Then
                     If Value <> "" Then Value &= " And "
                     Value &= "Independent Special Post-16 Institution Learning Support Worker"
                 End If
-                If TeacherID_EWCRegistrationCategory And TortenixCoreEnums.EWCRegistrationCategoryEnum.YouthWorker Then
+                If TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.YouthWorker Then
                     If Value <> "" Then Value &= " And "
                     Value &= "Youth Worker"
                 End If
-                If TeacherID_EWCRegistrationCategory And TortenixCoreEnums.EWCRegistrationCategoryEnum.PrincipalsAndSeniorLeadersInFE Then
+                If TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.PrincipalsAndSeniorLeadersInFE Then
                     If Value <> "" Then Value &= " And "
                     Value &= "Principals and senior leaders in further education"
                 End If
-                If TeacherID_EWCRegistrationCategory And TortenixCoreEnums.EWCRegistrationCategoryEnum.IndependantSchoolTeacher Then
+                If TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.IndependantSchoolTeacher Then
                     If Value <> "" Then Value &= " And "
                     Value &= "IndependantSchoolTeacher"
                 End If
-                If TeacherID_EWCRegistrationCategory And TortenixCoreEnums.EWCRegistrationCategoryEnum.FELearningSupportWorker Then
+                If TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.FELearningSupportWorker Then
                     If Value <> "" Then Value &= " And "
                     Value &= "FE Learning Support Worker"
                 End If
-                If TeacherID_EWCRegistrationCategory And TortenixCoreEnums.EWCRegistrationCategoryEnum.SchoolLearningSupportWorker Then
+                If TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.SchoolLearningSupportWorker Then
                     If Value <> "" Then Value &= " And "
                     Value &= "School Learning Support Worker"
                 End If
-                If TeacherID_EWCRegistrationCategory And TortenixCoreEnums.EWCRegistrationCategoryEnum.AdultLearningPractitioners Then
+                If TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.AdultLearningPractitioners Then
                     If Value <> "" Then Value &= " And "
                     Value &= "Adult learning practitioners"
                 End If
-                If TeacherID_EWCRegistrationCategory And TortenixCoreEnums.EWCRegistrationCategoryEnum.IndependentSpecialPost16InstitutionTeacher Then
+                If TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.IndependentSpecialPost16InstitutionTeacher Then
                     If Value <> "" Then Value &= " And "
                     Value &= "Independent Special Post-16 Institution Teacher"
                 End If
-                If TeacherID_EWCRegistrationCategory And TortenixCoreEnums.EWCRegistrationCategoryEnum.YouthSupportWorker Then
+                If TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.YouthSupportWorker Then
                     If Value <> "" Then Value &= " And "
                     Value &= "Youth Support Worker"
                 End If
-                If TeacherID_EWCRegistrationCategory And TortenixCoreEnums.EWCRegistrationCategoryEnum.IndependentSchoolLearningSupportWorker Then
+                If TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.IndependentSchoolLearningSupportWorker Then
                     If Value <> "" Then Value &= " And "
                     Value &= "Independent School Learning Support Worker"
                 End If
-                If TeacherID_EWCRegistrationCategory And TortenixCoreEnums.EWCRegistrationCategoryEnum.WorkBasedLearningPractitioner Then
+                If TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.WorkBasedLearningPractitioner Then
                     If Value <> "" Then Value &= " And "
                     Value &= "Work Based Learning Practitioner"
                 End If
-                If TeacherID_EWCRegistrationCategory And TortenixCoreEnums.EWCRegistrationCategoryEnum.FETeacher Then
+                If TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.FETeacher Then
                     If Value <> "" Then Value &= " And "
                     Value &= "FE Teacher"
                 End If
@@ -640,7 +640,7 @@ Partial Public Class TuitionApplicantViewModel
                             ' In read-only mode the field is hidden only when the whole value
                             ' equals None. Any other combination stays visible, including one made
                             ' only of bits that _Formatted does not name.
-                            If TeacherID_EWCRegistrationCategory = TortenixCoreEnums.EWCRegistrationCategoryEnum.None Then Return False
+                            If TeacherID_EWCRegistrationCategory = TeacherModel.EWCRegistrationCategoryEnum.None Then Return False
                             Return True
                         Case Else
                             Return True

@@ -22,7 +22,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataProxy.DataViewModeEnum.DataView Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.DataView Then
                         ' A missing link and a link with no Bursary1 both leave HasValue False, so
                         ' either one hides the field in DataView.
                         If Not TransferedFrom_Bursary1.HasValue Then Return False Else Return True
@@ -83,7 +83,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataProxy.DataViewModeEnum.DataView Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.DataView Then
                         ' Zero counts as empty. A bursary of exactly 0 is hidden in DataView
                         ' unless the user forces Show, while negative amounts are shown.
                         If TransferedFrom_Bursary1Amt = 0 Then Return False Else Return True
@@ -124,7 +124,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataProxy.DataViewModeEnum.DataView Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.DataView Then
                         ' A missing link and an unset Bursary2 both hide the field in DataView.
                         If Not TransferedFrom_Bursary2.HasValue Then Return False Else Return True
                     Else
@@ -171,7 +171,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataProxy.DataViewModeEnum.DataView Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.DataView Then
                         ' A zero amount is treated as empty and hidden in DataView.
                         If TransferedFrom_Bursary2Amt = 0 Then Return False Else Return True
                     Else
@@ -211,7 +211,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataProxy.DataViewModeEnum.DataView Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.DataView Then
                         ' Remission is shown in DataView only when the link exists and carries a
                         ' value.
                         If Not TransferedFrom_Remission.HasValue Then Return False Else Return True
@@ -250,7 +250,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataProxy.DataViewModeEnum.DataView Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.DataView Then
                         ' Subsidy is shown in DataView only when the link exists and carries a
                         ' value.
                         If Not TransferedFrom_Subsidy.HasValue Then Return False Else Return True
@@ -292,7 +292,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataProxy.DataViewModeEnum.DataView Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.DataView Then
                         ' VB's string "=" treats Nothing as equal to "". A missing link, a null
                         ' description and an empty one therefore all hide the field in DataView.
                         ' Whitespace-only text is not equal to "" and is still shown.
@@ -341,7 +341,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataProxy.DataViewModeEnum.DataView Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.DataView Then
                         ' A zero discount is hidden in DataView, and any non-zero value, including
                         ' a negative one, is shown.
                         If TransferedFrom_Discount = 0 Then Return False Else Return True
@@ -380,7 +380,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataProxy.DataViewModeEnum.DataView Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.DataView Then
                         ' Nothing and "" compare equal here, so a missing link hides the narrative
                         ' in DataView.
                         If TransferedFrom_Narrative = "" Then Return False Else Return True
@@ -430,7 +430,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataProxy.DataViewModeEnum.DataView Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.DataView Then
                         ' A missing link and a null FinishDate both hide the field in DataView.
                         If Not TransferedFrom_FinishDate.HasValue Then Return False Else Return True
                     Else
@@ -480,7 +480,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataProxy.DataViewModeEnum.DataView Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.DataView Then
                         ' The field is hidden in DataView when the link or its date is missing.
                         If Not TransferedFrom_LeaveRequestNotificationDate.HasValue Then Return False Else Return True
                     Else
@@ -528,7 +528,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataProxy.DataViewModeEnum.DataView Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.DataView Then
                         ' The field is hidden in DataView when the link or its date is missing.
                         If Not TransferedFrom_LeaveRequestDate.HasValue Then Return False Else Return True
                     Else
@@ -566,7 +566,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataProxy.DataViewModeEnum.DataView Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.DataView Then
                         ' A null or empty LeaveRequestInfo hides the field in DataView, because VB
                         ' string equality treats both as "".
                         If TransferedFrom_LeaveRequestInfo = "" Then Return False Else Return True
@@ -605,7 +605,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataProxy.DataViewModeEnum.DataView Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.DataView Then
                         ' A null or empty LeaveReasonInfo hides the field in DataView, for the
                         ' same reason.
                         If TransferedFrom_LeaveReasonInfo = "" Then Return False Else Return True
@@ -644,7 +644,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataProxy.DataViewModeEnum.DataView Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.DataView Then
                         ' The field is hidden in DataView when the link is missing or LeaveReason
                         ' has no value.
                         If Not TransferedFrom_LeaveReason.HasValue Then Return False Else Return True
@@ -683,7 +683,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataProxy.DataViewModeEnum.DataView Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.DataView Then
                         ' Tags are compared as one whole string. Null or empty hides the field in
                         ' DataView, and any other content shows it.
                         If TransferedFrom_Tags = "" Then Return False Else Return True
@@ -732,7 +732,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataProxy.DataViewModeEnum.DataView Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.DataView Then
                         ' The field is hidden in DataView when the link or OfferDate is missing.
                         If Not TransferedFrom_OfferDate.HasValue Then Return False Else Return True
                     Else

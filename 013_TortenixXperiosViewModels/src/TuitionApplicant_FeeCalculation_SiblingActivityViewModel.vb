@@ -93,7 +93,7 @@ Public Class TuitionApplicant_FeeCalculation_SiblingActivityViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
                     Select Case Me.ViewMode
-                        Case ListItemBaseViewModel.ViewModeEnum.ViewMode
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
                             ' For an Integer, comparing with Nothing means comparing with 0, so
                             ' year 0 is treated as empty and hidden in ViewMode.
                             If Me.AcademicYearNo = Nothing Then
@@ -163,7 +163,7 @@ Public Class TuitionApplicant_FeeCalculation_SiblingActivityViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
                     Select Case Me.ViewMode
-                        Case ListItemBaseViewModel.ViewModeEnum.ViewMode
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
                             ' Only a missing Debtor is hidden. Any Guid value counts as filled.
                             If Me.Debtor Is Nothing Then
 
@@ -228,7 +228,7 @@ Public Class TuitionApplicant_FeeCalculation_SiblingActivityViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
                     Select Case Me.ViewMode
-                        Case ListItemBaseViewModel.ViewModeEnum.ViewMode
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
                             If Me.PupilID Is Nothing Then
 
                                 Return False
@@ -292,7 +292,7 @@ Public Class TuitionApplicant_FeeCalculation_SiblingActivityViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
                     Select Case Me.ViewMode
-                        Case ListItemBaseViewModel.ViewModeEnum.ViewMode
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
                             ' For a Long, comparing with Nothing means comparing with 0, so
                             ' activity 0 is hidden in ViewMode.
                             If Me.SiblingActivity = Nothing Then
@@ -378,7 +378,7 @@ Public Class TuitionApplicant_FeeCalculation_SiblingActivityViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
                     Select Case Me.ViewMode
-                        Case ListItemBaseViewModel.ViewModeEnum.ViewMode
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
                             If Me.StartDate Is Nothing Then
 
                                 Return False

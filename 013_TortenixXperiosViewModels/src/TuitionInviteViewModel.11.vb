@@ -151,7 +151,7 @@ Partial Public Class TuitionInviteViewModel
                     Select Case ViewMode
                         ' View is the only mode that hides empty values. In every other mode the
                         ' field is shown even when blank.
-                        Case Is = DTOModels.ViewModeEnum.View
+                        Case Is = TortenixCoreEnums.ViewModeEnum.View
                             ' The = comparison treats Nothing as "", so a missing note hides the
                             ' field in View mode just as an empty one does. Whitespace-only text
                             ' is not equal to "" and stays visible.
@@ -201,7 +201,7 @@ Partial Public Class TuitionInviteViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Is = DTOModels.ViewModeEnum.View
+                        Case Is = TortenixCoreEnums.ViewModeEnum.View
                             ' Only Nothing hides the field in View mode. Any Guid value counts as
                             ' set. Nothing also results when PupilID_PupilLK itself is Nothing,
                             ' because of the ?. access.
@@ -242,7 +242,7 @@ Partial Public Class TuitionInviteViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Is = DTOModels.ViewModeEnum.View
+                        Case Is = TortenixCoreEnums.ViewModeEnum.View
                             If PupilID_Disability2 Is Nothing Then Return False
                             Return True
                         Case Else
@@ -280,7 +280,7 @@ Partial Public Class TuitionInviteViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Is = DTOModels.ViewModeEnum.View
+                        Case Is = TortenixCoreEnums.ViewModeEnum.View
                             If PupilID_Disability3 Is Nothing Then Return False
                             Return True
                         Case Else
@@ -318,7 +318,7 @@ Partial Public Class TuitionInviteViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Is = DTOModels.ViewModeEnum.View
+                        Case Is = TortenixCoreEnums.ViewModeEnum.View
                             If PupilID_Disability4 Is Nothing Then Return False
                             Return True
                         Case Else
@@ -356,7 +356,7 @@ Partial Public Class TuitionInviteViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Is = DTOModels.ViewModeEnum.View
+                        Case Is = TortenixCoreEnums.ViewModeEnum.View
                             If PupilID_Disability5 Is Nothing Then Return False
                             Return True
                         Case Else
@@ -394,7 +394,7 @@ Partial Public Class TuitionInviteViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Is = DTOModels.ViewModeEnum.View
+                        Case Is = TortenixCoreEnums.ViewModeEnum.View
                             If PupilID_Disability6 Is Nothing Then Return False
                             Return True
                         Case Else
@@ -432,7 +432,7 @@ Partial Public Class TuitionInviteViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Is = DTOModels.ViewModeEnum.View
+                        Case Is = TortenixCoreEnums.ViewModeEnum.View
                             If PupilID_Disability7 Is Nothing Then Return False
                             Return True
                         Case Else
@@ -470,7 +470,7 @@ Partial Public Class TuitionInviteViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Is = DTOModels.ViewModeEnum.View
+                        Case Is = TortenixCoreEnums.ViewModeEnum.View
                             If PupilID_Disability8 Is Nothing Then Return False
                             Return True
                         Case Else
@@ -514,7 +514,7 @@ Partial Public Class TuitionInviteViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Is = DTOModels.ViewModeEnum.View
+                        Case Is = TortenixCoreEnums.ViewModeEnum.View
                             ' Only 0 counts as empty. An offset of 0 hides the field in View mode,
                             ' while -1 or 2 keep it shown. Outside View mode it is always shown.
                             If PupilID_SchoolYearOffset = 0 Then Return False
@@ -592,7 +592,7 @@ Partial Public Class TuitionInviteViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Is = DTOModels.ViewModeEnum.View
+                        Case Is = TortenixCoreEnums.ViewModeEnum.View
                             ' VB string = treats Nothing as equal to "", so a pupil with no
                             ' BeenInCare code is hidden in View mode as well. The check uses the
                             ' raw code, not _Formatted. An unrecognised code such as "X" therefore
@@ -690,7 +690,7 @@ Partial Public Class TuitionInviteViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Is = DTOModels.ViewModeEnum.View
+                        Case Is = TortenixCoreEnums.ViewModeEnum.View
                             ' Nothing and "" both count as empty under VB string equality, so
                             ' either one hides the field in View mode.
                             If PupilID_TimeInCare = "" Then Return False
@@ -775,7 +775,7 @@ Partial Public Class TuitionInviteViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Is = DTOModels.ViewModeEnum.View
+                        Case Is = TortenixCoreEnums.ViewModeEnum.View
                             ' Nothing here covers both a pupil with no first contact and a missing
                             ' PupilID_PupilLK.
                             If PupilID_Contact1ID Is Nothing Then Return False
@@ -815,7 +815,7 @@ Partial Public Class TuitionInviteViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Is = DTOModels.ViewModeEnum.View
+                        Case Is = TortenixCoreEnums.ViewModeEnum.View
                             ' The same Nothing rule as Contact1ID applies, checked separately for
                             ' the second contact.
                             If PupilID_Contact2ID Is Nothing Then Return False
@@ -859,7 +859,7 @@ Partial Public Class TuitionInviteViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Is = DTOModels.ViewModeEnum.View
+                        Case Is = TortenixCoreEnums.ViewModeEnum.View
                             ' Hidden in View mode only when the type is Nothing, even if
                             ' Contact1ID is set.
                             If PupilID_Contact1RelationshipType Is Nothing Then Return False

@@ -62,7 +62,7 @@ Partial Public Class TuitionInviteViewModel
     ''' The attribute ties this read-only property to the OfferApplicants column of tblSubsidy. The
     ''' value is read only through HireSubsidy_SubsidyLK.
     ''' </summary>
-    <VSEditor(tablename:="tblSubsidy", Fieldname:="OfferApplicants")>
+    <VSEditor("tblSubsidy", "OfferApplicants")>
     Public ReadOnly Property HireSubsidy_OfferApplicants As Boolean
         Get
             ' Design mode returns False without touching HireSubsidy_SubsidyLK.
@@ -153,7 +153,7 @@ Partial Public Class TuitionInviteViewModel
     ''' The read-only properties of tblTuitionApplicant all read through
     ''' TuitionApplicant_TuitionApplicantLK and return Nothing when it is missing.
     ''' </summary>
-    <VSEditor(tablename:="tblTuitionApplicant", Fieldname:="PupilID")>
+    <VSEditor("tblTuitionApplicant", "PupilID")>
     Public ReadOnly Property TuitionApplicant_PupilID As Guid?
         Get
             ' Design mode returns a placeholder, so the designer can render the field without a
@@ -205,7 +205,7 @@ Partial Public Class TuitionInviteViewModel
             End Select
         End Get
     End Property
-    <VSEditor(tablename:="tblTuitionApplicant", Fieldname:="Booker")>
+    <VSEditor("tblTuitionApplicant", "Booker")>
     Public ReadOnly Property TuitionApplicant_Booker As Guid?
         Get
             If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
@@ -251,7 +251,7 @@ Partial Public Class TuitionInviteViewModel
             End Select
         End Get
     End Property
-    <VSEditor(tablename:="tblTuitionApplicant", Fieldname:="ServiceType")>
+    <VSEditor("tblTuitionApplicant", "ServiceType")>
     Public ReadOnly Property TuitionApplicant_ServiceType As Guid
         Get
             If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
@@ -299,7 +299,7 @@ Partial Public Class TuitionInviteViewModel
             End Select
         End Get
     End Property
-    <VSEditor(tablename:="tblTuitionApplicant", Fieldname:="VenueContactID")>
+    <VSEditor("tblTuitionApplicant", "VenueContactID")>
     Public ReadOnly Property TuitionApplicant_VenueContactID As Guid
         Get
             If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
@@ -349,7 +349,7 @@ Partial Public Class TuitionInviteViewModel
             End Select
         End Get
     End Property
-    <VSEditor(tablename:="tblTuitionApplicant", Fieldname:="Debtor")>
+    <VSEditor("tblTuitionApplicant", "Debtor")>
     Public ReadOnly Property TuitionApplicant_Debtor As Guid?
         Get
             If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
@@ -397,7 +397,7 @@ Partial Public Class TuitionInviteViewModel
             End Select
         End Get
     End Property
-    <VSEditor(tablename:="tblTuitionApplicant", Fieldname:="ActivityPlan")>
+    <VSEditor("tblTuitionApplicant", "ActivityPlan")>
     Public ReadOnly Property TuitionApplicant_ActivityPlan As Guid?
         Get
             If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
@@ -443,7 +443,7 @@ Partial Public Class TuitionInviteViewModel
             End Select
         End Get
     End Property
-    <VSEditor(tablename:="tblTuitionApplicant", Fieldname:="ApplicationDateTime")>
+    <VSEditor("tblTuitionApplicant", "ApplicationDateTime")>
     Public ReadOnly Property TuitionApplicant_ApplicationDateTime As DateTime
         Get
             ' The string literal is turned into a DateTime by VB's implicit conversion at run
@@ -516,7 +516,7 @@ Partial Public Class TuitionInviteViewModel
     ''' The reference is limited to 20 characters by the attribute. The getter does not truncate or
     ''' check the length.
     ''' </summary>
-    <VSEditor(tablename:="tblTuitionApplicant", Fieldname:="ApplicationRef", MaxLength:=20)>
+    <VSEditor("tblTuitionApplicant", "ApplicationRef", MaxLength:=20)>
     Public ReadOnly Property TuitionApplicant_ApplicationRef As String
         Get
             ' This placeholder text appears only in design mode.
@@ -569,7 +569,7 @@ Partial Public Class TuitionInviteViewModel
     ''' Status holds a single letter (MaxLength 1), and the Select Case in
     ''' TuitionApplicant_Status_Formatted depends on that.
     ''' </summary>
-    <VSEditor(tablename:="tblTuitionApplicant", Fieldname:="Status", MaxLength:=1)>
+    <VSEditor("tblTuitionApplicant", "Status", MaxLength:=1)>
     Public ReadOnly Property TuitionApplicant_Status As String
         Get
             If Bootstrapper.IsDesignMode Then Return "A"
@@ -907,7 +907,7 @@ Partial Public Class TuitionInviteViewModel
             End Select
         End Get
     End Property
-    <VSEditor(tablename:="tblTuitionApplicant", Fieldname:="InterestSource")>
+    <VSEditor("tblTuitionApplicant", "InterestSource")>
     Public ReadOnly Property TuitionApplicant_InterestSource As Guid?
         Get
             If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")

@@ -30,7 +30,7 @@ Partial Public Class TuitionInviteViewModel
                 ' With no user setting, View mode hides a zero cost, including the 0 returned when
                 ' no plan year is linked. Every other mode shows the field even when it is zero.
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = TortenixCoreEnums.ViewModelModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         If Me.ActivityPlanYear_Term3Cost = 0 Then Return False
                     End If
                     Return True
@@ -93,7 +93,7 @@ Partial Public Class TuitionInviteViewModel
                     Return True
 
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = TortenixCoreEnums.ViewModelModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         If Me.ActivityPlanYear_Term4Cost = 0 Then Return False
                     End If
                     Return True
@@ -149,7 +149,7 @@ Partial Public Class TuitionInviteViewModel
                     Return True
 
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = TortenixCoreEnums.ViewModelModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' A zero Term 5 cost, including the no-lookup case, hides the field in
                         ' View mode.
                         If Me.ActivityPlanYear_Term5Cost = 0 Then Return False
@@ -207,7 +207,7 @@ Partial Public Class TuitionInviteViewModel
                     Return True
 
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = TortenixCoreEnums.ViewModelModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' A zero Term 6 cost hides the field in View mode.
                         If Me.ActivityPlanYear_Term6Cost = 0 Then Return False
                     End If
@@ -264,7 +264,7 @@ Partial Public Class TuitionInviteViewModel
                     Return True
 
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = TortenixCoreEnums.ViewModelModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' Nothing invoiced for Term 1, or no plan year, hides the field in View
                         ' mode.
                         If Me.ActivityPlanYear_Term1Invoiced = 0 Then Return False
@@ -319,7 +319,7 @@ Partial Public Class TuitionInviteViewModel
                     Return True
 
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = TortenixCoreEnums.ViewModelModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' A zero Term 2 invoiced amount hides the field in View mode.
                         If Me.ActivityPlanYear_Term2Invoiced = 0 Then Return False
                     End If
@@ -373,7 +373,7 @@ Partial Public Class TuitionInviteViewModel
                     Return True
 
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = TortenixCoreEnums.ViewModelModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' A zero Term 3 invoiced amount hides the field in View mode.
                         If Me.ActivityPlanYear_Term3Invoiced = 0 Then Return False
                     End If
@@ -427,7 +427,7 @@ Partial Public Class TuitionInviteViewModel
                     Return True
 
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = TortenixCoreEnums.ViewModelModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' A zero Term 4 invoiced amount hides the field in View mode.
                         If Me.ActivityPlanYear_Term4Invoiced = 0 Then Return False
                     End If
@@ -481,7 +481,7 @@ Partial Public Class TuitionInviteViewModel
                     Return True
 
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = TortenixCoreEnums.ViewModelModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' A zero Term 5 invoiced amount hides the field in View mode.
                         If Me.ActivityPlanYear_Term5Invoiced = 0 Then Return False
                     End If
@@ -535,7 +535,7 @@ Partial Public Class TuitionInviteViewModel
                     Return True
 
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = TortenixCoreEnums.ViewModelModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' A zero Term 6 invoiced amount hides the field in View mode.
                         If Me.ActivityPlanYear_Term6Invoiced = 0 Then Return False
                     End If
@@ -585,7 +585,7 @@ Partial Public Class TuitionInviteViewModel
                 ' With no user setting the flag is shown in every mode. A False value never hides
                 ' it, unlike the zero check on the numeric fields.
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = TortenixCoreEnums.ViewModelModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                     End If
                     Return True
 
@@ -629,7 +629,7 @@ Partial Public Class TuitionInviteViewModel
                     Return True
 
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = TortenixCoreEnums.ViewModelModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' A school year of 0, including the no-lookup case, hides the field in
                         ' View mode.
                         If Me.ActivityPlanYear_SchoolYear = 0 Then Return False
@@ -676,7 +676,7 @@ Partial Public Class TuitionInviteViewModel
                     Return True
 
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = TortenixCoreEnums.ViewModelModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' Zero pupils and a missing plan year both hide the count in View mode.
                         If Me.ActivityPlanYear_NoOfPupils = 0 Then Return False
                     End If
@@ -726,7 +726,7 @@ Partial Public Class TuitionInviteViewModel
                     Return True
 
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = TortenixCoreEnums.ViewModelModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' VB string equality treats Nothing as "", so a missing rate lookup hides
                         ' this field in View mode, the same as a blank description.
                         If Me.TuitionActivityRate_ActivityRateDsc = "" Then Return False
@@ -808,7 +808,7 @@ Partial Public Class TuitionInviteViewModel
                     Return True
 
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = TortenixCoreEnums.ViewModelModeEnum.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' A missing rate lookup returns Nothing, which compares equal to "" here.
                         ' The type is therefore hidden in View mode when no rate is linked.
                         If Me.TuitionActivityRate_ActivityRateType = "" Then Return False

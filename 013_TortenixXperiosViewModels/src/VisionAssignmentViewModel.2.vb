@@ -231,7 +231,7 @@ Partial Public Class VisionAssignmentViewModel
                 case TortenixCoreEnums.CheckVisibilityEnum.Show: return  true
                 case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Me.ViewMode
-                        case DataEnums.ViewModeEnum.modify
+                        case TortenixCoreEnums.ViewModeEnum.modify
                             If Me.PartnerResponseDate Is Nothing Then
                                 Return False
                             Else
@@ -294,7 +294,7 @@ Partial Public Class VisionAssignmentViewModel
                 case TortenixCoreEnums.CheckVisibilityEnum.Show: return  true
                 case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Me.ViewMode
-                        case DataEnums.ViewModeEnum.modify
+                        case TortenixCoreEnums.ViewModeEnum.modify
                             If Me.PartnerResponseNote = "" Then
                                 Return False
                             Else
@@ -621,7 +621,7 @@ Partial Public Class VisionAssignmentViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Tortenix.Xperios.Core.DataEnums.ViewModeEnum.modify
+                        Case TortenixCoreEnums.ViewModeEnum.modify
                             If Me.TeacherID_DateStarted Is Nothing Then Return False
                             Return True
                         Case Else
@@ -669,7 +669,7 @@ Partial Public Class VisionAssignmentViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Tortenix.Xperios.Core.DataEnums.ViewModeEnum.modify
+                        Case TortenixCoreEnums.ViewModeEnum.modify
                             If Me.TeacherID_DateFinished Is Nothing Then Return False
                             Return True
                         Case Else
@@ -707,7 +707,7 @@ Partial Public Class VisionAssignmentViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Tortenix.Xperios.Core.DataEnums.ViewModeEnum.modify
+                        Case TortenixCoreEnums.ViewModeEnum.modify
                             If Me.TeacherID_PayReference = "" Then Return False
                             Return True
                         Case Else

@@ -19,7 +19,7 @@ Partial Public Class VisionAssignmentViewModel
     ''' MaxLength is the editor limit declared for tblTeacher.EmergencyContactTelNo. Keep it in step
     ''' with that column's size, or the editor and the stored value disagree on length.
     ''' </summary>
-    <VSEditor(table:="tblTeacher", field:="EmergencyContactTelNo", MaxLength:=20)>
+    <VSEditor("tblTeacher", "EmergencyContactTelNo", MaxLength:=20)>
     Public ReadOnly Property Moderator_EmergencyContactTelNo As String
         Get
             ' Design mode returns placeholder text instead of touching the lookup. Because the
@@ -81,7 +81,7 @@ Partial Public Class VisionAssignmentViewModel
     End Property
 #End Region
 #Region "EmergencyContactEmail"
-    <VSEditor(table:="tblTeacher", field:="EmergencyContactEmail", MaxLength:=100)>
+    <VSEditor("tblTeacher", "EmergencyContactEmail", MaxLength:=100)>
     Public ReadOnly Property Moderator_EmergencyContactEmail As String
         Get
             If IsDesignMode Then : Return "(EmergencyContactEmail Value)" : End If
@@ -169,7 +169,7 @@ Partial Public Class VisionAssignmentViewModel
     ''' These fields are mapped to tblContact but read through Moderator_TeacherLK, so the teacher
     ''' lookup object exposes the contact columns as well as the teacher ones.
     ''' </summary>
-    <VSEditor(table:="tblContact", field:="Title", MaxLength:=10)>
+    <VSEditor("tblContact", "Title", MaxLength:=10)>
     Public ReadOnly Property Moderator_Title As String
         Get
             If IsDesignMode Then : Return "(Title Value)" : End If
@@ -215,7 +215,7 @@ Partial Public Class VisionAssignmentViewModel
     End Property
 #End Region
 #Region "FirstName"
-    <VSEditor(table:="tblContact", field:="FirstName", MaxLength:=30)>
+    <VSEditor("tblContact", "FirstName", MaxLength:=30)>
     Public ReadOnly Property Moderator_FirstName As String
         Get
             If IsDesignMode Then : Return "(FirstName Value)" : End If
@@ -260,7 +260,7 @@ Partial Public Class VisionAssignmentViewModel
     End Property
 #End Region
 #Region "LastName"
-    <VSEditor(table:="tblContact", field:="LastName", MaxLength:=30)>
+    <VSEditor("tblContact", "LastName", MaxLength:=30)>
     Public ReadOnly Property Moderator_LastName As String
         Get
             If IsDesignMode Then : Return "(LastName Value)" : End If
@@ -305,7 +305,7 @@ Partial Public Class VisionAssignmentViewModel
     End Property
 #End Region
 #Region "Email"
-    <VSEditor(table:="tblContact", field:="Email", MaxLength:=100)>
+    <VSEditor("tblContact", "Email", MaxLength:=100)>
     Public ReadOnly Property Moderator_Email As String
         Get
             If IsDesignMode Then : Return "(Email Value)" : End If
@@ -350,7 +350,7 @@ Partial Public Class VisionAssignmentViewModel
     End Property
 #End Region
 #Region "WorkEmail"
-    <VSEditor(table:="tblContact", field:="WorkEmail", MaxLength:=100)>
+    <VSEditor("tblContact", "WorkEmail", MaxLength:=100)>
     Public ReadOnly Property Moderator_WorkEmail As String
         Get
             If IsDesignMode Then : Return "(WorkEmail Value)" : End If
@@ -395,7 +395,7 @@ Partial Public Class VisionAssignmentViewModel
     End Property
 #End Region
 #Region "Mobile1"
-    <VSEditor(table:="tblContact", field:="Mobile1", MaxLength:=20)>
+    <VSEditor("tblContact", "Mobile1", MaxLength:=20)>
     Public ReadOnly Property Moderator_Mobile1 As String
         Get
             If IsDesignMode Then : Return "(Mobile1 Value)" : End If
@@ -440,7 +440,7 @@ Partial Public Class VisionAssignmentViewModel
     End Property
 #End Region
 #Region "AddressLine1"
-    <VSEditor(table:="tblContact", field:="AddressLine1", MaxLength:=50)>
+    <VSEditor("tblContact", "AddressLine1", MaxLength:=50)>
     Public ReadOnly Property Moderator_AddressLine1 As String
         Get
             If IsDesignMode Then : Return "(AddressLine1 Value)" : End If
@@ -485,7 +485,7 @@ Partial Public Class VisionAssignmentViewModel
     End Property
 #End Region
 #Region "AddressLine2"
-    <VSEditor(table:="tblContact", field:="AddressLine2", MaxLength:=50)>
+    <VSEditor("tblContact", "AddressLine2", MaxLength:=50)>
     Public ReadOnly Property Moderator_AddressLine2 As String
         Get
             If IsDesignMode Then : Return "(AddressLine2 Value)" : End If
@@ -530,7 +530,7 @@ Partial Public Class VisionAssignmentViewModel
     End Property
 #End Region
 #Region "Town"
-    <VSEditor(table:="tblContact", field:="Town", MaxLength:=50)>
+    <VSEditor("tblContact", "Town", MaxLength:=50)>
     Public ReadOnly Property Moderator_Town As String
         Get
             If IsDesignMode Then : Return "(Town Value)" : End If
@@ -575,7 +575,7 @@ Partial Public Class VisionAssignmentViewModel
     End Property
 #End Region
 #Region "County"
-    <VSEditor(table:="tblContact", field:="County", MaxLength:=50)>
+    <VSEditor("tblContact", "County", MaxLength:=50)>
     Public ReadOnly Property Moderator_County As String
         Get
             If IsDesignMode Then : Return "(County Value)" : End If
@@ -620,7 +620,7 @@ Partial Public Class VisionAssignmentViewModel
     End Property
 #End Region
 #Region "PostCode"
-    <VSEditor(table:="tblContact", field:="PostCode", MaxLength:=10)>
+    <VSEditor("tblContact", "PostCode", MaxLength:=10)>
     Public ReadOnly Property Moderator_PostCode As String
         Get
             If IsDesignMode Then : Return "(PostCode Value)" : End If
@@ -667,7 +667,7 @@ Partial Public Class VisionAssignmentViewModel
     End Property
 #End Region
 #Region "ZendevioContactID"
-    <VSEditor(table:="tblContact", field:="ZendevioContactID")>
+    <VSEditor("tblContact", "ZendevioContactID")>
     Public ReadOnly Property Moderator_ZendevioContactID As Guid?
         Get
             ' Design mode returns a Guid value rather than Nothing, so the field counts as present
@@ -719,7 +719,7 @@ Partial Public Class VisionAssignmentViewModel
     End Property
 #End Region
 #Region "BlockAllCommunication"
-    <VSEditor(table:="tblContact", field:="BlockAllCommunication")>
+    <VSEditor("tblContact", "BlockAllCommunication")>
     Public ReadOnly Property Moderator_BlockAllCommunication As Boolean
         Get
             ' Nothing converted to Boolean is False, so at design time the box shows unticked
@@ -769,7 +769,7 @@ Partial Public Class VisionAssignmentViewModel
 #End Region
 #Region "Partner (Teacher)"
 #Region "DateStarted"
-    <VSEditor(table:="tblTeacher", field:="DateStarted")>
+    <VSEditor("tblTeacher", "DateStarted")>
     Public ReadOnly Property Partner_DateStarted As Date?
         Get
             ' Design-time sample date. It is non-Nothing, so the formatted text and list/form
@@ -842,7 +842,7 @@ Partial Public Class VisionAssignmentViewModel
     End Property
 #End Region
 #Region "DateFinished"
-    <VSEditor(table:="tblTeacher", field:="DateFinished")>
+    <VSEditor("tblTeacher", "DateFinished")>
     Public ReadOnly Property Partner_DateFinished As Date?
         Get
             If IsDesignMode Then : Return CDate("01-Jan-2000") : End If
@@ -905,7 +905,7 @@ Partial Public Class VisionAssignmentViewModel
     End Property
 #End Region
 #Region "PayReference"
-    <VSEditor(table:="tblTeacher", field:="PayReference", MaxLength:=20)>
+    <VSEditor("tblTeacher", "PayReference", MaxLength:=20)>
     Public ReadOnly Property Partner_PayReference As String
         Get
             If IsDesignMode Then : Return "(PayReference Value)" : End If
@@ -956,7 +956,7 @@ Partial Public Class VisionAssignmentViewModel
     End Property
 #End Region
 #Region "DOB"
-    <VSEditor(table:="tblTeacher", field:="DOB")>
+    <VSEditor("tblTeacher", "DOB")>
     Public ReadOnly Property Partner_DOB As Date?
         Get
             If IsDesignMode Then : Return CDate("01-Jan-2000") : End If
@@ -1019,7 +1019,7 @@ Partial Public Class VisionAssignmentViewModel
     End Property
 #End Region
 #Region "QualifiedTeacher"
-    <VSEditor(table:="tblTeacher", field:="QualifiedTeacher")>
+    <VSEditor("tblTeacher", "QualifiedTeacher")>
     Public ReadOnly Property Partner_QualifiedTeacher As Boolean
         Get
             ' Nothing as Boolean is False, so at design time the box shows unticked.

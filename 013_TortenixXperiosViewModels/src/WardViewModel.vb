@@ -87,7 +87,7 @@ Partial Public Class WardViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Bootstrapper.ViewModeEnum.Full Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Full Then
                         If LocalAuthority.HasValue = False Then Return False
                         Return True
                     Else
@@ -144,7 +144,7 @@ Partial Public Class WardViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Bootstrapper.ViewModeEnum.Full Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Full Then
                         Return True
                     Else
                         Return True
@@ -200,7 +200,7 @@ Partial Public Class WardViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Bootstrapper.ViewModeEnum.Full Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Full Then
                         ' In Visual Basic, Nothing = "" is True, so a null description also hides
                         ' the field in Full mode.
                         If WardDsc = "" Then Return False
@@ -341,7 +341,7 @@ Partial Public Class WardViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Bootstrapper.ViewModeEnum.Full Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Full Then
                         If LocalAuthority_LocalAuthorityDsc = "" Then Return False
                         Return True
                     Else
@@ -371,7 +371,7 @@ Partial Public Class WardViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Bootstrapper.ViewModeEnum.Full Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Full Then
                         If LocalAuthority_LocalAuthorityNo = "" Then Return False
                         Return True
                     Else
@@ -394,7 +394,7 @@ Partial Public Class WardViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = Bootstrapper.ViewModeEnum.Full Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Full Then
                         Return True
                     Else
                         Return True

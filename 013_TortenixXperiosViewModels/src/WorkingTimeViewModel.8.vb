@@ -72,7 +72,7 @@ Partial Public Class WorkingTimeViewModel
                     ' Only Edit mode hides empty values. Every other view mode shows the field
                     ' even when no contact is linked.
                     Select Case Me.ViewMode
-                        Case Core.ViewModelViewMode.Edit
+                        Case TortenixCoreEnums.ViewModeEnum.Edit
                             ' The getter returns 0 both for a missing contact and for a stored
                             ' latitude of exactly 0. Both are hidden in Edit mode, and the two
                             ' cases cannot be told apart here.
@@ -179,7 +179,7 @@ Partial Public Class WorkingTimeViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Core.ViewModelViewMode.Edit
+                        Case TortenixCoreEnums.ViewModeEnum.Edit
                             ' VB's = on strings treats Nothing and "" as equal, so tags are
                             ' hidden in Edit mode both when the contact has no tags and when
                             ' no contact is loaded. Switching to Is Nothing or String.Equals
@@ -286,7 +286,7 @@ Partial Public Class WorkingTimeViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Core.ViewModelViewMode.Edit
+                        Case TortenixCoreEnums.ViewModeEnum.Edit
                             ' Is Nothing covers both a contact without an anonymised date and
                             ' no contact at all.
                             If Me.ContactID_AnonymisedDate Is Nothing Then
@@ -730,7 +730,7 @@ Partial Public Class WorkingTimeViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Core.ViewModelViewMode.Edit
+                        Case TortenixCoreEnums.ViewModeEnum.Edit
                             ' The same string rule applies here: Nothing from a missing
                             ' contact and an empty account number both hide the field in Edit
                             ' mode.
@@ -784,7 +784,7 @@ Partial Public Class WorkingTimeViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Core.ViewModelViewMode.Edit
+                        Case TortenixCoreEnums.ViewModeEnum.Edit
                             ' Customer number 0 and a missing contact read the same here, so
                             ' both hide the field in Edit mode.
                             If Me.ContactID_CustomerNo = 0 Then
@@ -836,7 +836,7 @@ Partial Public Class WorkingTimeViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Core.ViewModelViewMode.Edit
+                        Case TortenixCoreEnums.ViewModeEnum.Edit
                             ' This hides the field when there is no school area or no contact.
                             ' Design mode returns a value, so the field stays visible in the
                             ' designer.
@@ -888,7 +888,7 @@ Partial Public Class WorkingTimeViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Core.ViewModelViewMode.Edit
+                        Case TortenixCoreEnums.ViewModeEnum.Edit
                             ' This hides the field when there is no centre area or no contact.
                             ' Design mode returns a value, so the field stays visible in the
                             ' designer.
@@ -940,7 +940,7 @@ Partial Public Class WorkingTimeViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Core.ViewModelViewMode.Edit
+                        Case TortenixCoreEnums.ViewModeEnum.Edit
                             ' This hides the field when there is no teacher area or no
                             ' contact. Design mode returns a value, so the field stays visible
                             ' in the designer.
@@ -994,7 +994,7 @@ Partial Public Class WorkingTimeViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case Core.ViewModelViewMode.Edit
+                        Case TortenixCoreEnums.ViewModeEnum.Edit
                             ' The same string rule applies here: a missing contact and an
                             ' empty school name both hide the field in Edit mode.
                             If Me.ContactID_SchoolName = "" Then

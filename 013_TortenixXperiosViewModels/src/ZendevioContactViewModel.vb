@@ -1585,16 +1585,16 @@ Public Class ZendevioContactViewModel
             ' When InNoAdminMode is set the mask is 0, so this reads False even if the
             ' Administrator bit is stored. Otherwise the mask is -1, which keeps every bit. Only
             ' the getter is masked; the setter below still writes the bit.
-            Return (ZendevioRole And TortenixCoreEnums.ZendevioRoleEnum.Administrator And If(InNoAdminMode, 0, -1)) <> 0
+            Return (ZendevioRole And ZendevioContactModel.ZendevioRoleEnum.Administrator And If(InNoAdminMode, 0, -1)) <> 0
         End Get
         Set(value As Boolean)
             If value Then
                 ' Or sets the Administrator bit and And Not clears it, leaving the other role bits
                 ' as they are. The write goes through ZendevioRole, which does the change
                 ' tracking.
-                ZendevioRole = ZendevioRole Or TortenixCoreEnums.ZendevioRoleEnum.Administrator
+                ZendevioRole = ZendevioRole Or ZendevioContactModel.ZendevioRoleEnum.Administrator
             Else
-                ZendevioRole = ZendevioRole And Not TortenixCoreEnums.ZendevioRoleEnum.Administrator
+                ZendevioRole = ZendevioRole And Not ZendevioContactModel.ZendevioRoleEnum.Administrator
             End If
             ' ZendevioRole has already raised its own name and ZendevioRole_Formatted by this
             ' point.
@@ -1604,15 +1604,15 @@ Public Class ZendevioContactViewModel
 
     Public Property ZendevioRole_Moderator As Boolean
         Get
-            Return (ZendevioRole And TortenixCoreEnums.ZendevioRoleEnum.Moderator) <> 0
+            Return (ZendevioRole And ZendevioContactModel.ZendevioRoleEnum.Moderator) <> 0
         End Get
         Set(value As Boolean)
             If value Then
                 ' Or sets the Moderator bit and And Not clears it, leaving the other roles
                 ' unchanged. Tracking happens in the ZendevioRole setter.
-                ZendevioRole = ZendevioRole Or TortenixCoreEnums.ZendevioRoleEnum.Moderator
+                ZendevioRole = ZendevioRole Or ZendevioContactModel.ZendevioRoleEnum.Moderator
             Else
-                ZendevioRole = ZendevioRole And Not TortenixCoreEnums.ZendevioRoleEnum.Moderator
+                ZendevioRole = ZendevioRole And Not ZendevioContactModel.ZendevioRoleEnum.Moderator
             End If
             RaisePropertyChanged("ZendevioRole_Moderator")
         End Set
@@ -1620,15 +1620,15 @@ Public Class ZendevioContactViewModel
 
     Public Property ZendevioRole_Translator As Boolean
         Get
-            Return (ZendevioRole And TortenixCoreEnums.ZendevioRoleEnum.Translator) <> 0
+            Return (ZendevioRole And ZendevioContactModel.ZendevioRoleEnum.Translator) <> 0
         End Get
         Set(value As Boolean)
             If value Then
                 ' Or sets the Translator bit and And Not clears it, leaving the other roles
                 ' unchanged. Tracking happens in the ZendevioRole setter.
-                ZendevioRole = ZendevioRole Or TortenixCoreEnums.ZendevioRoleEnum.Translator
+                ZendevioRole = ZendevioRole Or ZendevioContactModel.ZendevioRoleEnum.Translator
             Else
-                ZendevioRole = ZendevioRole And Not TortenixCoreEnums.ZendevioRoleEnum.Translator
+                ZendevioRole = ZendevioRole And Not ZendevioContactModel.ZendevioRoleEnum.Translator
             End If
             RaisePropertyChanged("ZendevioRole_Translator")
         End Set
@@ -1942,24 +1942,24 @@ Public Class ZendevioContactViewModel
     ''' </summary>
     Public ReadOnly Property ZendevioLanguage_Formatted As String
         Get
-            Const cf = TortenixCoreEnums.ZendevioLanguageEnum.Chinese
-            Const Df = TortenixCoreEnums.ZendevioLanguageEnum.Danish
-            Const Dn = TortenixCoreEnums.ZendevioLanguageEnum.Dutch
-            Const Es = TortenixCoreEnums.ZendevioLanguageEnum.Estonian
-            Const Fn = TortenixCoreEnums.ZendevioLanguageEnum.Finnish
-            Const Fr = TortenixCoreEnums.ZendevioLanguageEnum.French
-            Const Gr = TortenixCoreEnums.ZendevioLanguageEnum.German
-            Const Hi = TortenixCoreEnums.ZendevioLanguageEnum.Hindi
-            Const Ic = TortenixCoreEnums.ZendevioLanguageEnum.Icelandic
-            Const It = TortenixCoreEnums.ZendevioLanguageEnum.Italian
-            Const Jp = TortenixCoreEnums.ZendevioLanguageEnum.Japanese
-            Const Nr = TortenixCoreEnums.ZendevioLanguageEnum.Norwegian
-            Const Pn = TortenixCoreEnums.ZendevioLanguageEnum.Punjabi
-            Const Su = TortenixCoreEnums.ZendevioLanguageEnum.Spanish
-            Const Ru = TortenixCoreEnums.ZendevioLanguageEnum.Russian
-            Const Sv = TortenixCoreEnums.ZendevioLanguageEnum.Swedish
-            Const Wl = TortenixCoreEnums.ZendevioLanguageEnum.Welsh
-            Const No = TortenixCoreEnums.ZendevioLanguageEnum.None
+            Const cf = ZendevioContactModel.ZendevioLanguageEnum.Chinese
+            Const Df = ZendevioContactModel.ZendevioLanguageEnum.Danish
+            Const Dn = ZendevioContactModel.ZendevioLanguageEnum.Dutch
+            Const Es = ZendevioContactModel.ZendevioLanguageEnum.Estonian
+            Const Fn = ZendevioContactModel.ZendevioLanguageEnum.Finnish
+            Const Fr = ZendevioContactModel.ZendevioLanguageEnum.French
+            Const Gr = ZendevioContactModel.ZendevioLanguageEnum.German
+            Const Hi = ZendevioContactModel.ZendevioLanguageEnum.Hindi
+            Const Ic = ZendevioContactModel.ZendevioLanguageEnum.Icelandic
+            Const It = ZendevioContactModel.ZendevioLanguageEnum.Italian
+            Const Jp = ZendevioContactModel.ZendevioLanguageEnum.Japanese
+            Const Nr = ZendevioContactModel.ZendevioLanguageEnum.Norwegian
+            Const Pn = ZendevioContactModel.ZendevioLanguageEnum.Punjabi
+            Const Su = ZendevioContactModel.ZendevioLanguageEnum.Spanish
+            Const Ru = ZendevioContactModel.ZendevioLanguageEnum.Russian
+            Const Sv = ZendevioContactModel.ZendevioLanguageEnum.Swedish
+            Const Wl = ZendevioContactModel.ZendevioLanguageEnum.Welsh
+            Const No = ZendevioContactModel.ZendevioLanguageEnum.None
 
             Dim str As String = ""
             ' When the user has a formatted value for this field, that text is returned as is and
@@ -2385,10 +2385,10 @@ Public Class ZendevioContactViewModel
 
     Public ReadOnly Property ZendevioRole_Formatted As String
         Get
-            Const Ad = TortenixCoreEnums.ZendevioRoleEnum.Administrator
-            Const Ms = TortenixCoreEnums.ZendevioRoleEnum.Moderator
-            Const Ts = TortenixCoreEnums.ZendevioRoleEnum.Translator
-            Const No = TortenixCoreEnums.ZendevioRoleEnum.None
+            Const Ad = ZendevioContactModel.ZendevioRoleEnum.Administrator
+            Const Ms = ZendevioContactModel.ZendevioRoleEnum.Moderator
+            Const Ts = ZendevioContactModel.ZendevioRoleEnum.Translator
+            Const No = ZendevioContactModel.ZendevioRoleEnum.None
 
             Dim str As String = ""
             If Not UserGetFormattedValue("ZendevioRole", str) Then
@@ -2412,7 +2412,7 @@ Public Class ZendevioContactViewModel
                 End If
                 ' Organisation is tested directly on the enum. It has no entry in the Roles
                 ' dictionary.
-                If (ZendevioRole And TortenixCoreEnums.ZendevioRoleEnum.Organisation) <> 0 Then
+                If (ZendevioRole And ZendevioContactModel.ZendevioRoleEnum.Organisation) <> 0 Then
                     If str <> "" Then str += " And "
                     str += "Organisation"
                 End If

@@ -19,8 +19,8 @@ Partial Public Class tblDLTuitionInvoiceLineViewModel
             If Me.UserCodeCheckVisibility("ManualAmount") = Tortenix.Xperios.Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified Then
                 ' With no user-code rule, the amount is offered only while adding or editing; View
                 ' and any other mode hide it.
-                If Me.ViewMode = XperiosEnums.tblFormViewModesEnum.Add Then Return True
-                If Me.ViewMode = XperiosEnums.tblFormViewModesEnum.Edit Then Return True
+                If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Add Then Return True
+                If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Edit Then Return True
                 Return False
             End If
             Return False

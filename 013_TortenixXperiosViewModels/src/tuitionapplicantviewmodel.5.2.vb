@@ -27,9 +27,9 @@ Partial Public Class TuitionApplicantViewModel
                     ' In this single-line form the Else binds to the inner If, so once the mode
                     ' matches the line always returns True or False. Any other mode falls through
                     ' to the next line.
-                    If Me.ViewMode = XperiosEnums.tblFormViewModesEnum.Add Then If Me.Term1InvoiceLineID_SiblingDiscountValue = Nothing Then Return False Else Return True
-                    If Me.ViewMode = XperiosEnums.tblFormViewModesEnum.Edit Then If Me.Term1InvoiceLineID_SiblingDiscountValue = Nothing Then Return False Else Return True
-                    If Me.ViewMode = XperiosEnums.tblFormViewModesEnum.View Then If Me.Term1InvoiceLineID_SiblingDiscountValue = Nothing Then Return False Else Return True
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Add Then If Me.Term1InvoiceLineID_SiblingDiscountValue = Nothing Then Return False Else Return True
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Edit Then If Me.Term1InvoiceLineID_SiblingDiscountValue = Nothing Then Return False Else Return True
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then If Me.Term1InvoiceLineID_SiblingDiscountValue = Nothing Then Return False Else Return True
                     ' A view mode other than Add, Edit or View hides the field.
                     Return False
                 Case Else
@@ -82,9 +82,9 @@ Partial Public Class TuitionApplicantViewModel
                 Case Is = Tortenix.Xperios.Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' VB string equality treats Nothing as equal to "". So an empty type and a
                     ' missing lookup row both hide the field, while a single space still shows it.
-                    If Me.ViewMode = XperiosEnums.tblFormViewModesEnum.Add Then If Me.Term1InvoiceLineID_MultiDiscountType = "" Then Return False Else Return True
-                    If Me.ViewMode = XperiosEnums.tblFormViewModesEnum.Edit Then If Me.Term1InvoiceLineID_MultiDiscountType = "" Then Return False Else Return True
-                    If Me.ViewMode = XperiosEnums.tblFormViewModesEnum.View Then If Me.Term1InvoiceLineID_MultiDiscountType = "" Then Return False Else Return True
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Add Then If Me.Term1InvoiceLineID_MultiDiscountType = "" Then Return False Else Return True
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Edit Then If Me.Term1InvoiceLineID_MultiDiscountType = "" Then Return False Else Return True
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then If Me.Term1InvoiceLineID_MultiDiscountType = "" Then Return False Else Return True
                     Return False
                 Case Else
                     Return False
@@ -134,9 +134,9 @@ Partial Public Class TuitionApplicantViewModel
                 Case Is = Tortenix.Xperios.Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' For a Single, Nothing means 0.0, so only an exact zero hides the field. Any
                     ' non-zero value, however small, still shows it.
-                    If Me.ViewMode = XperiosEnums.tblFormViewModesEnum.Add Then If Me.Term1InvoiceLineID_MultiDiscountValue = Nothing Then Return False Else Return True
-                    If Me.ViewMode = XperiosEnums.tblFormViewModesEnum.Edit Then If Me.Term1InvoiceLineID_MultiDiscountValue = Nothing Then Return False Else Return True
-                    If Me.ViewMode = XperiosEnums.tblFormViewModesEnum.View Then If Me.Term1InvoiceLineID_MultiDiscountValue = Nothing Then Return False Else Return True
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Add Then If Me.Term1InvoiceLineID_MultiDiscountValue = Nothing Then Return False Else Return True
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Edit Then If Me.Term1InvoiceLineID_MultiDiscountValue = Nothing Then Return False Else Return True
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then If Me.Term1InvoiceLineID_MultiDiscountValue = Nothing Then Return False Else Return True
                     Return False
                 Case Else
                     Return False
@@ -201,9 +201,9 @@ Partial Public Class TuitionApplicantViewModel
                 Case Is = Tortenix.Xperios.Core.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case Is = Tortenix.Xperios.Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' A zero unit charge hides the field, even in View mode.
-                    If Me.ViewMode = XperiosEnums.tblFormViewModesEnum.Add Then If Me.Term1InvoiceLineID_UnitCharge = Nothing Then Return False Else Return True
-                    If Me.ViewMode = XperiosEnums.tblFormViewModesEnum.Edit Then If Me.Term1InvoiceLineID_UnitCharge = Nothing Then Return False Else Return True
-                    If Me.ViewMode = XperiosEnums.tblFormViewModesEnum.View Then If Me.Term1InvoiceLineID_UnitCharge = Nothing Then Return False Else Return True
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Add Then If Me.Term1InvoiceLineID_UnitCharge = Nothing Then Return False Else Return True
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Edit Then If Me.Term1InvoiceLineID_UnitCharge = Nothing Then Return False Else Return True
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then If Me.Term1InvoiceLineID_UnitCharge = Nothing Then Return False Else Return True
                     Return False
                 Case Else
                     Return False

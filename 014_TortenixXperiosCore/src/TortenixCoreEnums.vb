@@ -1468,6 +1468,7 @@ Public Class TortenixCoreEnums
         AddFromZoom = LookupMode
         DesignView = DesignMode
         SearchHidden = SearchMode
+        FilterItem = SearchMode
         viewset = ViewMode
         ResultModify = EditMode
         EditFields = EditMode
@@ -1491,6 +1492,9 @@ Public Class TortenixCoreEnums
         Read_Only_Mode = ViewMode
         View_DisplayModeOnly = ViewMode
         Update_ReadOnly = ViewMode
+        ContentView = ViewMode
+        _Unknown = ViewMode
+        Completion = ViewMode
         EditValue = EditMode
     End Enum
 

@@ -96,6 +96,32 @@ Public Class ServiceTypeModel
         ' The hire lookups' names for the two resource hire categories.
         Pupil = PupilResourceHire
         School = OrganisationResourceHire
+        ' The consultation event filters' names: the five tuition categories, then one for each other kind.
+        Activity = CentreDirectTuition
+        ClassPeriod = SchoolDirectTuition
+        PrivateLesson = Centre1to1Tuition
+        RoomSlot = School1to1Tuition
+        VenuePeriod = Home1to1Tuition
+        GroupPeriod = GroupMembership
+        AuditionPeriod = Auditions
+        ExamPeriod = ExamsSessions
+        [Event] = Events
+        StudyPeriod = Study
+        ' The activity plan's names.
+        Group = GroupMembership
+        Exam = ExamsSessions
+        Assessment = ExamsSessions
+        Scheduledpurchase = ScheduledPurchases
+        ' The pupil activity rows' names.
+        Audition = Auditions
+        ExamSession = ExamsSessions
+        CentreOneToOne = Centre1to1Tuition
+        CentreSmallGroup = CentreDirectTuition
+        School1To1 = School1to1Tuition
+        SchoolSmallGroup = SchoolDirectTuition
+        Home1To1 = Home1to1Tuition
+        PupVenueHire = PupilResourceHire
+        OrgVenueHire = OrganisationResourceHire
     End Enum
     Public Enum ServiceTypeCategorySetEnum
         AllServiceTypeCategory = 1

@@ -65,6 +65,29 @@ Public Class XperiosEnums
 		DiscountCode = 7
 		Discount = 8
 		Goods = 9
+		' The view models name the stages by what is worked out at them (forSubsidyValue) or by the
+		' running amount they are applied to in the first order (CostPlusDiscount); both stand for the same stage.
+		forDiscountCode = DiscountCode
+		CostOnly = DiscountCode
+		forSubsidyValue = Subsidy
+		CostPlusDiscount = Subsidy
+		forSiblingDiscountValue = Sibling
+		SiblingDiscount = Sibling
+		CostPlusDiscLessSubsidy = Sibling
+		forMultiDiscountValue = MultiActivity
+		MultiDiscount = MultiActivity
+		CostPlusDiscLessSubsSiblDisc = MultiActivity
+		forRemissionValue = Remission
+		CostPlusDiscLessSubsSiblDiscLessMultiDisc = Remission
+		forBursary1 = Bursary1
+		CostPlusDiscLessSubsSiblDiscLessMultiDiscLessRemission = Bursary1
+		forBursary2 = Bursary2
+		CostPlusDiscLessSubsSiblDiscLessMultiDiscLessRemissionLessBursary1Amt = Bursary2
+		forDiscount = Discount
+		CostPlusDiscLessSubsSiblDiscLessMultiDiscLessRemissionLessBursary1AmtLessBursary2Amt = Discount
+		forGoods = Goods
+		VAT = Goods
+		CostPlusDiscLessSubsSiblDiscLessMultiDiscLessRemissionLessBursary1AmtLessBursary2AmtLessDiscount = Goods
 
 	End Enum
 
@@ -98,5 +121,25 @@ Public Class XperiosEnums
 		ContactCategoryXperiosUser = 8192
 		ContactCategoryRepairer = 16384
 		ContactCategoryXperiosCustomer = 32768
+		' The view models name the categories without the prefix, as ContactModel.ContactCategoryEnum does
+		' (ParentGuardian and XperiosTeacher take its values).
+		None = ContactCategoryContact
+		User = ContactCategoryUser
+		Debtor = ContactCategoryDebtor
+		Creditor = ContactCategoryCreditor
+		Crediror = ContactCategoryCreditor
+		School = ContactCategorySchool
+		Centre = ContactCategoryCentre
+		Teacher = ContactCategoryTeacher
+		Staff = ContactCategoryTeacher
+		Booker = ContactCategoryBooker
+		Prospect = ContactCategoryProspect
+		ParentGuardian = 256
+		Pupil = ContactCategoryPupil
+		XperiosTeacher = 1024
+		XperiosUser = ContactCategoryXperiosUser
+		Repairer = ContactCategoryRepairer
+		XperiosCustomer = ContactCategoryXperiosCustomer
+		Customer = ContactCategoryXperiosCustomer
 	End Enum
 End Class

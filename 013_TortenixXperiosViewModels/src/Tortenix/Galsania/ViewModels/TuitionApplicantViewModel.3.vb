@@ -336,7 +336,7 @@ Namespace Global.Tortenix.Xperios.ViewModels
                 If (Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode) Then
                     ' The designer shows the Asset case so the formatted text has a value to
                     ' render.
-                    Return Enums.LedgerCodeTypeEnum.Asset
+                    Return LedgerCodeModel.LedgerCodeTypeEnum.Asset
                 End If
                 ' The property is Integer, so a Nothing from ?. becomes 0 when no ledger code
                 ' resolves. Callers cannot tell "unlinked" apart from whatever type has the value
@@ -353,9 +353,9 @@ Namespace Global.Tortenix.Xperios.ViewModels
                 If UserGetFormattedValue("LedgerCode_LedgerCodeType", strOut) = False Then
                     ' Only Asset and Income have built-in text.
                     Select Case (LedgerCode_LedgerCodeType)
-                        Case Enums.LedgerCodeTypeEnum.Asset
+                        Case LedgerCodeModel.LedgerCodeTypeEnum.Asset
                             strOut = "Asset"
-                        Case Enums.LedgerCodeTypeEnum.Income
+                        Case LedgerCodeModel.LedgerCodeTypeEnum.Income
                             strOut = "Income"
                         ' Any other type value, including the 0 from an unlinked record, formats
                         ' as blank.
@@ -390,7 +390,7 @@ Namespace Global.Tortenix.Xperios.ViewModels
                         If (Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Output) Then
                             ' In Output mode a type equal to nvm hides the field. Every other
                             ' value, including ones with no formatted text, stays visible.
-                            If (Me.LedgerCode_LedgerCodeType = Enums.LedgerCodeTypeEnum.nvm) Then
+                            If (Me.LedgerCode_LedgerCodeType = LedgerCodeModel.LedgerCodeTypeEnum.nvm) Then
                                 Return False
                             Else
                                 Return True
