@@ -11,7 +11,7 @@ Public Class ActivityCategoryViewModel
     Inherits RecordCardBaseViewModel(Of ActivityCategoryModel)
 
 
-    <VSEditor(table:="tblActivityCategory", field:="ActivityCategory")>
+    <VSEditor("tblActivityCategory", "ActivityCategory")>
     Public Property ActivityCategory As Guid
         Get
             ' Returns the key value from the linked LK model or item model.
@@ -74,7 +74,7 @@ Public Class ActivityCategoryViewModel
             Return ToolTip
         End Get
     End Property
-    <VSEditor(table:="tblActivityCategory", field:="ActivityCategoryDsc", MaxLength:=200)>
+    <VSEditor("tblActivityCategory", "ActivityCategoryDsc", MaxLength:=200)>
     Public Property ActivityCategoryDsc As String
         Get
             ' Returns the key value from the linked LK model or item model.

@@ -298,19 +298,6 @@ Partial Public Class ActivityPlanYearViewModel
 
     End Sub
 
-    Private OrgFrequency As String
-    Private OrgTerm1Sessions As Integer
-    Private OrgTerm2Sessions As Integer
-    Private OrgTerm3Sessions As Integer
-    Private OrgTerm4Sessions As Integer
-    Private OrgTerm5Sessions As Integer
-    Private OrgTerm6Sessions As Integer
-    Private OrgTerm1Start As Date?
-    Private OrgTerm2Start As Date?
-    Private OrgTerm3Start As Date?
-    Private OrgTerm4Start As Date?
-    Private OrgTerm5Start As Date?
-    Private OrgTerm6Start As Date?
     Public Sub SaveOriginalValues()
         ' Frequency is captured along with the session counts and start dates.
         OrgFrequency = Me.Frequency

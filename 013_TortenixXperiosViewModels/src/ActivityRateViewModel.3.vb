@@ -205,7 +205,7 @@ Partial Public Class ActivityRateViewModel
                     ' In Add mode the field stays hidden until FreePeriods has a value. In
                     ' Visual Basic, Nothing = "" is True, so a Nothing value also hides it. In
                     ' other view modes it always shows.
-                    If ViewMode = DataEnums.ViewModeEnum.Add Then
+                    If ViewMode = ViewModeEnum.Add Then
                         bResult = If(FreePeriods = "", False, True)
                     Else
                         bResult = True
@@ -427,7 +427,7 @@ Partial Public Class ActivityRateViewModel
 
                     ' Both branches return True, so with no user-code rule this field shows in
                     ' every view mode.
-                    If ViewMode = DataEnums.ViewModeEnum.Add Then
+                    If ViewMode = ViewModeEnum.Add Then
                         bResult = True
                     Else
                         bResult = True
@@ -536,7 +536,7 @@ Partial Public Class ActivityRateViewModel
 
                     ' Both branches return True, so with no user-code rule this field shows in
                     ' every view mode.
-                    If ViewMode = DataEnums.ViewModeEnum.Add Then
+                    If ViewMode = ViewModeEnum.Add Then
                         bResult = True
                     Else
                         bResult = True
@@ -645,7 +645,7 @@ Partial Public Class ActivityRateViewModel
 
                     ' Both branches return True, so with no user-code rule this field shows in
                     ' every view mode.
-                    If ViewMode = DataEnums.ViewModeEnum.Add Then
+                    If ViewMode = ViewModeEnum.Add Then
                         bResult = True
                     Else
                         bResult = True
@@ -754,7 +754,7 @@ Partial Public Class ActivityRateViewModel
 
                     ' Both branches return True, so with no user-code rule this field shows in
                     ' every view mode.
-                    If ViewMode = DataEnums.ViewModeEnum.Add Then
+                    If ViewMode = ViewModeEnum.Add Then
                         bResult = True
                     Else
                         bResult = True

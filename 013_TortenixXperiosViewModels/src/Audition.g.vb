@@ -51,7 +51,7 @@ Partial Public Class AuditionViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = RecordCardBaseViewModel(Of AuditionModel).ViewModeEnum.Lookup Then
+                    If Me.ViewMode = ViewModeEnum.Lookup Then
                         If Me.[AuditionCode] = "" Then Return False Else Return True
                     Else
                         'Method used to determine visibility when in 'Default' ViewMode
@@ -114,7 +114,7 @@ Partial Public Class AuditionViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = RecordCardBaseViewModel(Of AuditionModel).ViewModeEnum.Lookup Then
+                    If Me.ViewMode = ViewModeEnum.Lookup Then
                         If Me.[AuditionDsc] = "" Then Return False Else Return True
                     Else
                         'Method used to determine visibility when in 'Default' ViewMode
@@ -203,7 +203,7 @@ Partial Public Class AuditionViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = RecordCardBaseViewModel(Of AuditionModel).ViewModeEnum.Lookup Then
+                    If Me.ViewMode = ViewModeEnum.Lookup Then
                         If Me.[AuditionResultForm] Is Nothing Then Return False Else Return True
                     Else
                         'Method used to determine visibility when in 'Default' ViewMode
@@ -290,7 +290,7 @@ Partial Public Class AuditionViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = RecordCardBaseViewModel(Of AuditionModel).ViewModeEnum.Lookup Then
+                    If Me.ViewMode = ViewModeEnum.Lookup Then
                         If Me.[AuditionStatus] = "" Then Return False Else Return True
                     Else
                         'Method used to determine visibility when in 'Default' ViewMode
@@ -397,7 +397,7 @@ Partial Public Class AuditionViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = RecordCardBaseViewModel(Of AuditionModel).ViewModeEnum.Lookup Then
+                    If Me.ViewMode = ViewModeEnum.Lookup Then
                         If Me.[CloseDate] = Nothing Then Return False Else Return True
                     Else
                         'Method used to determine visibility when in 'Default' ViewMode
@@ -470,7 +470,7 @@ Partial Public Class AuditionViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = RecordCardBaseViewModel(Of AuditionModel).ViewModeEnum.Lookup Then
+                    If Me.ViewMode = ViewModeEnum.Lookup Then
                         If Me.[Cost] = Nothing Then Return False Else Return True
                     Else
                         'Method used to determine visibility when in 'Default' ViewMode
@@ -562,7 +562,7 @@ Partial Public Class AuditionViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = RecordCardBaseViewModel(Of AuditionModel).ViewModeEnum.Lookup Then
+                    If Me.ViewMode = ViewModeEnum.Lookup Then
                         If Me.[CourseStartDate] Is Nothing Then Return False Else Return True
                     Else
                         'Method used to determine visibility when in 'Default' ViewMode
@@ -636,7 +636,7 @@ Partial Public Class AuditionViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = RecordCardBaseViewModel(Of AuditionModel).ViewModeEnum.Lookup Then
+                    If Me.ViewMode = ViewModeEnum.Lookup Then
                         If Me.[EndDate] = Nothing Then Return False Else Return True
                     Else
                         'Method used to determine visibility when in 'Default' ViewMode
@@ -700,7 +700,7 @@ Partial Public Class AuditionViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = RecordCardBaseViewModel(Of AuditionModel).ViewModeEnum.Lookup Then
+                    If Me.ViewMode = ViewModeEnum.Lookup Then
                         If Me.[EvidenceDsc] = "" Then Return False Else Return True
                     Else
                         'Method used to determine visibility when in 'Default' ViewMode
@@ -784,7 +784,7 @@ Partial Public Class AuditionViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = RecordCardBaseViewModel(Of AuditionModel).ViewModeEnum.Lookup Then
+                    If Me.ViewMode = ViewModeEnum.Lookup Then
                         If Me.[EvidenceRequired] = 0 Then Return False Else Return True
                     Else
                         'Method used to determine visibility when in 'Default' ViewMode

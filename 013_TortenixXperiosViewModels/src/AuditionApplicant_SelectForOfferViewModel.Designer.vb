@@ -91,7 +91,7 @@ Public Class AuditionApplicant_SelectForOfferViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = IBaseViewModel.ViewModeEnum.Read Then
+                    If Me.ViewMode = ViewModeEnum.Read Then
                         If Me.ActivityDsc = "" Then
                             Return False
                         Else
@@ -219,7 +219,7 @@ Public Class AuditionApplicant_SelectForOfferViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = IBaseViewModel.ViewModeEnum.Read Then
+                    If Me.ViewMode = ViewModeEnum.Read Then
                         If Me.ApplicationRef = "" Then
                             Return False
                         Else
@@ -286,7 +286,7 @@ Public Class AuditionApplicant_SelectForOfferViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = IBaseViewModel.ViewModeEnum.Read Then
+                    If Me.ViewMode = ViewModeEnum.Read Then
                         If Me.Bursary1Dsc = "" Then
                             Return False
                         Else
@@ -353,7 +353,7 @@ Public Class AuditionApplicant_SelectForOfferViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = IBaseViewModel.ViewModeEnum.Read Then
+                    If Me.ViewMode = ViewModeEnum.Read Then
                         If Me.Bursary2Dsc = "" Then
                             Return False
                         Else
@@ -420,7 +420,7 @@ Public Class AuditionApplicant_SelectForOfferViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = IBaseViewModel.ViewModeEnum.Read Then
+                    If Me.ViewMode = ViewModeEnum.Read Then
                         If Me.Capacity = 0 Then
                             Return False
                         Else
@@ -497,7 +497,7 @@ Public Class AuditionApplicant_SelectForOfferViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = IBaseViewModel.ViewModeEnum.Read Then
+                    If Me.ViewMode = ViewModeEnum.Read Then
                         If Me.Cost = 0 Then
                             Return False
                         Else
@@ -585,7 +585,7 @@ Public Class AuditionApplicant_SelectForOfferViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = IBaseViewModel.ViewModeEnum.Read Then
+                    If Me.ViewMode = ViewModeEnum.Read Then
                         If Me.Debtor.HasValue = False Then
                             Return False
                         Else
@@ -652,7 +652,7 @@ Public Class AuditionApplicant_SelectForOfferViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = IBaseViewModel.ViewModeEnum.Read Then
+                    If Me.ViewMode = ViewModeEnum.Read Then
                         If Me.Deposit = 0 Then
                             Return False
                         Else
@@ -720,7 +720,7 @@ Public Class AuditionApplicant_SelectForOfferViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = IBaseViewModel.ViewModeEnum.Read Then
+                    If Me.ViewMode = ViewModeEnum.Read Then
                         If Me.DiscountCode = "" Then
                             Return False
                         Else
@@ -787,7 +787,7 @@ Public Class AuditionApplicant_SelectForOfferViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = IBaseViewModel.ViewModeEnum.Read Then
+                    If Me.ViewMode = ViewModeEnum.Read Then
                         If Me.DiscountCodeDsc = "" Then
                             Return False
                         Else
@@ -875,7 +875,7 @@ Public Class AuditionApplicant_SelectForOfferViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = IBaseViewModel.ViewModeEnum.Read Then
+                    If Me.ViewMode = ViewModeEnum.Read Then
                         If Me.DiscountCodeID.HasValue = False Then
                             Return False
                         Else
@@ -942,7 +942,7 @@ Public Class AuditionApplicant_SelectForOfferViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = IBaseViewModel.ViewModeEnum.Read Then
+                    If Me.ViewMode = ViewModeEnum.Read Then
                         If Me.DiscountCodeType = "" Then
                             Return False
                         Else
@@ -1035,7 +1035,7 @@ Public Class AuditionApplicant_SelectForOfferViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = IBaseViewModel.ViewModeEnum.Read Then
+                    If Me.ViewMode = ViewModeEnum.Read Then
                         If Me.DiscountCodeValue = 0 Then
                             Return False
                         Else
@@ -1378,7 +1378,7 @@ Public Class AuditionApplicant_SelectForOfferViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = IBaseViewModel.ViewModeEnum.Read Then
+                    If Me.ViewMode = ViewModeEnum.Read Then
                         If Me.PaymentDueBy.HasValue = False Then
                             Return False
                         Else
@@ -1445,7 +1445,7 @@ Public Class AuditionApplicant_SelectForOfferViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = IBaseViewModel.ViewModeEnum.Read Then
+                    If Me.ViewMode = ViewModeEnum.Read Then
                         If Me.PupilName = "" Then
                             Return False
                         Else
@@ -1512,7 +1512,7 @@ Public Class AuditionApplicant_SelectForOfferViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = IBaseViewModel.ViewModeEnum.Read Then
+                    If Me.ViewMode = ViewModeEnum.Read Then
                         If Me.Status = "" Then
                             Return False
                         Else
@@ -1650,7 +1650,7 @@ Public Class AuditionApplicant_SelectForOfferViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = IBaseViewModel.ViewModeEnum.Read Then
+                    If Me.ViewMode = ViewModeEnum.Read Then
                         If Me.VATRate = 0 Then
                             Return False
                         Else

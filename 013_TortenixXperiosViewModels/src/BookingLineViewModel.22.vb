@@ -35,7 +35,7 @@ Partial Public Class BookingLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
                     Select Case ViewMode
-                        Case XperiosViewModel.ViewModeType.Read
+                        Case ViewModeEnum.Read
                             ' In VB a string that is Nothing compares equal to "". A missing
                             ' applicant (Nothing) and a blank note are therefore both hidden in
                             ' read mode.
@@ -94,7 +94,7 @@ Partial Public Class BookingLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
                     Select Case ViewMode
-                        Case XperiosViewModel.ViewModeType.Read
+                        Case ViewModeEnum.Read
                             ' A Boolean has no empty state, so Hire Required shows in read mode
                             ' whether True or False. False is also what a missing applicant
                             ' yields.
@@ -145,7 +145,7 @@ Partial Public Class BookingLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
                     Select Case ViewMode
-                        Case XperiosViewModel.ViewModeType.Read
+                        Case ViewModeEnum.Read
                             ' Hidden in read mode only when the Guid? has no value. A linked
                             ' applicant holding Guid.Empty would still be shown.
                             If Not TransferedFrom_HireID.HasValue Then Return False Else Return True
@@ -194,7 +194,7 @@ Partial Public Class BookingLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
                     Select Case ViewMode
-                        Case XperiosViewModel.ViewModeType.Read
+                        Case ViewModeEnum.Read
                             If TransferedFrom_CurrentLevel = "" Then Return False Else Return True
                         Case Else
                             Return True
@@ -243,7 +243,7 @@ Partial Public Class BookingLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
                     Select Case ViewMode
-                        Case XperiosViewModel.ViewModeType.Read
+                        Case ViewModeEnum.Read
                             ' A plain Guid has no HasValue, so Activity is not hidden in read mode
                             ' even when it is Guid.Empty.
                             Return True
@@ -291,7 +291,7 @@ Partial Public Class BookingLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
                     Select Case ViewMode
-                        Case XperiosViewModel.ViewModeType.Read
+                        Case ViewModeEnum.Read
                             ' A Guid? with no value hides the teacher in read mode. This covers
                             ' both a missing applicant and an applicant with no teacher.
                             If Not TransferedFrom_TeacherID.HasValue Then Return False Else Return True
@@ -339,7 +339,7 @@ Partial Public Class BookingLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
                     Select Case ViewMode
-                        Case XperiosViewModel.ViewModeType.Read
+                        Case ViewModeEnum.Read
                             If Not TransferedFrom_Subject.HasValue Then Return False Else Return True
                         Case Else
                             Return True
@@ -385,7 +385,7 @@ Partial Public Class BookingLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
                     Select Case ViewMode
-                        Case XperiosViewModel.ViewModeType.Read
+                        Case ViewModeEnum.Read
                             If Not TransferedFrom_ActivityRate.HasValue Then Return False Else Return True
                         Case Else
                             Return True
@@ -431,7 +431,7 @@ Partial Public Class BookingLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
                     Select Case ViewMode
-                        Case XperiosViewModel.ViewModeType.Read
+                        Case ViewModeEnum.Read
                             If Not TransferedFrom_Bursary1.HasValue Then Return False Else Return True
                         Case Else
                             Return True
@@ -495,7 +495,7 @@ Partial Public Class BookingLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
                     Select Case ViewMode
-                        Case XperiosViewModel.ViewModeType.Read
+                        Case ViewModeEnum.Read
                             ' Only exactly 0 counts as empty here. A negative amount still shows
                             ' in read mode.
                             If TransferedFrom_Bursary1Amt = 0 Then Return False Else Return True
@@ -543,7 +543,7 @@ Partial Public Class BookingLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
                     Select Case ViewMode
-                        Case XperiosViewModel.ViewModeType.Read
+                        Case ViewModeEnum.Read
                             If Not TransferedFrom_Bursary2.HasValue Then Return False Else Return True
                         Case Else
                             Return True
@@ -600,7 +600,7 @@ Partial Public Class BookingLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
                     Select Case ViewMode
-                        Case XperiosViewModel.ViewModeType.Read
+                        Case ViewModeEnum.Read
                             ' As with Bursary 1, a zero amount is hidden in read mode and a
                             ' negative one is shown.
                             If TransferedFrom_Bursary2Amt = 0 Then Return False Else Return True
@@ -648,7 +648,7 @@ Partial Public Class BookingLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
                     Select Case ViewMode
-                        Case XperiosViewModel.ViewModeType.Read
+                        Case ViewModeEnum.Read
                             If Not TransferedFrom_Remission.HasValue Then Return False Else Return True
                         Case Else
                             Return True
@@ -694,7 +694,7 @@ Partial Public Class BookingLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
                     Select Case ViewMode
-                        Case XperiosViewModel.ViewModeType.Read
+                        Case ViewModeEnum.Read
                             If Not TransferedFrom_Subsidy.HasValue Then Return False Else Return True
                         Case Else
                             Return True
@@ -742,7 +742,7 @@ Partial Public Class BookingLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
                     Select Case ViewMode
-                        Case XperiosViewModel.ViewModeType.Read
+                        Case ViewModeEnum.Read
                             ' Nothing and "" both hide the discount description in read mode.
                             If TransferedFrom_DiscountDsc = "" Then Return False Else Return True
                         Case Else
@@ -800,7 +800,7 @@ Partial Public Class BookingLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
                     Select Case ViewMode
-                        Case XperiosViewModel.ViewModeType.Read
+                        Case ViewModeEnum.Read
                             ' A discount of exactly 0 is treated as empty. Any other value,
                             ' including a negative one, is shown.
                             If TransferedFrom_Discount = 0 Then Return False Else Return True
@@ -848,7 +848,7 @@ Partial Public Class BookingLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
                     Select Case ViewMode
-                        Case XperiosViewModel.ViewModeType.Read
+                        Case ViewModeEnum.Read
                             ' As with the other strings, Nothing and "" are both hidden in read
                             ' mode.
                             If TransferedFrom_Narrative = "" Then Return False Else Return True
@@ -911,7 +911,7 @@ Partial Public Class BookingLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
                     Select Case ViewMode
-                        Case XperiosViewModel.ViewModeType.Read
+                        Case ViewModeEnum.Read
                             ' A finish date with no value is hidden in read mode. A missing
                             ' applicant also gives no value.
                             If Not TransferedFrom_FinishDate.HasValue Then Return False Else Return True

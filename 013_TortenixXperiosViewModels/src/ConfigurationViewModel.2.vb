@@ -228,7 +228,7 @@ Partial Public Class ConfigurationViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case RecordCardBaseViewModel(Of Models.ConfigurationModel).ViewModeEnum.NoRecordSelected
+                        Case ViewModeEnum.NoRecordSelected
                             ' With no record loaded the getter returns Nothing. VB string
                             ' comparison treats Nothing as equal to "", so the field is hidden
                             ' both when no record exists and when the stored text is empty.
@@ -297,7 +297,7 @@ Partial Public Class ConfigurationViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case RecordCardBaseViewModel(Of Models.ConfigurationModel).ViewModeEnum.NoRecordSelected
+                        Case ViewModeEnum.NoRecordSelected
                             ' Nothing and "" compare equal here, so a missing record and an
                             ' empty line are both hidden.
                             If (AddressLine1 = "") Then
@@ -361,7 +361,7 @@ Partial Public Class ConfigurationViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case RecordCardBaseViewModel(Of Models.ConfigurationModel).ViewModeEnum.NoRecordSelected
+                        Case ViewModeEnum.NoRecordSelected
                             ' Nothing and "" compare equal here, so a missing record and an
                             ' empty line are both hidden.
                             If (AddressLine2 = "") Then
@@ -430,7 +430,7 @@ Partial Public Class ConfigurationViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case RecordCardBaseViewModel(Of Models.ConfigurationModel).ViewModeEnum.NoRecordSelected
+                        Case ViewModeEnum.NoRecordSelected
                             ' There is no emptiness test here, unlike the text fields. A Byte
                             ' always has a value (0 when no record is loaded), so the field
                             ' shows in every view mode.

@@ -34,8 +34,8 @@ Partial Public Class ConsultationEventBooking_SelectBookerSummaryViewModel
     ''' MaxLength is carried as attribute metadata only. The setter does not truncate or reject
     ''' longer text.
     ''' </summary>
-    <VSEditor(TableName:="tblActivityPlan",
-              FieldName:="ActivityPlanDsc",
+    <VSEditor("tblActivityPlan",
+              "ActivityPlanDsc",
               MaxLength:=100)>
     Public Property ActivityPlanDsc As String
         Get
@@ -130,8 +130,8 @@ Partial Public Class ConsultationEventBooking_SelectBookerSummaryViewModel
 #End Region
 
 #Region " ConsultationEventBooking "
-    <VSEditor(TableName:="tblConsultationEventBooking",
-              FieldName:="ConsultationEventBooking")>
+    <VSEditor("tblConsultationEventBooking",
+              "ConsultationEventBooking")>
     Public Property ConsultationEventBooking As System.Guid
         Get
             Dim Result As System.Guid
@@ -196,8 +196,8 @@ Partial Public Class ConsultationEventBooking_SelectBookerSummaryViewModel
 #End Region
 
 #Region " ConsultationEventSession "
-    <VSEditor(TableName:="tblConsultationEventBooking",
-              FieldName:="ConsultationEventSession")>
+    <VSEditor("tblConsultationEventBooking",
+              "ConsultationEventSession")>
     Public Property ConsultationEventSession As System.Guid
         Get
             Dim Result As System.Guid
@@ -257,8 +257,8 @@ Partial Public Class ConsultationEventBooking_SelectBookerSummaryViewModel
 #End Region
 
 #Region " ContactID "
-    <VSEditor(TableName:="tblConsultationEventBooking",
-              FieldName:="ContactID")>
+    <VSEditor("tblConsultationEventBooking",
+              "ContactID")>
     Public Property ContactID As System.Guid
         Get
             Dim Result As System.Guid
@@ -331,8 +331,8 @@ Partial Public Class ConsultationEventBooking_SelectBookerSummaryViewModel
             Return Result
         End Get
     End Property
-    <VSEditor(TableName:="tblConsultationEventBooking",
-              FieldName:="DateBooked")>
+    <VSEditor("tblConsultationEventBooking",
+              "DateBooked")>
     Public Property DateBooked As System.DateTime
         Get
             Dim Result As System.DateTime
@@ -401,8 +401,8 @@ Partial Public Class ConsultationEventBooking_SelectBookerSummaryViewModel
 #End Region
 
 #Region " DebtorFirstName "
-    <VSEditor(TableName:="tblContact",
-              FieldName:="DebtorFirstName",
+    <VSEditor("tblContact",
+              "DebtorFirstName",
               MaxLength:=30)>
     Public Property DebtorFirstName As String
         Get
@@ -473,8 +473,8 @@ Partial Public Class ConsultationEventBooking_SelectBookerSummaryViewModel
 #End Region
 
 #Region " DebtorLastName "
-    <VSEditor(TableName:="tblContact",
-              FieldName:="DebtorLastName",
+    <VSEditor("tblContact",
+              "DebtorLastName",
               MaxLength:=30)>
     Public Property DebtorLastName As String
         Get
@@ -545,8 +545,8 @@ Partial Public Class ConsultationEventBooking_SelectBookerSummaryViewModel
 #End Region
 
 #Region " DiaryID "
-    <VSEditor(TableName:="tblDiary",
-              FieldName:="DiaryID")>
+    <VSEditor("tblDiary",
+              "DiaryID")>
     Public Property DiaryID As System.Guid
         Get
             Dim Result As System.Guid
@@ -606,8 +606,8 @@ Partial Public Class ConsultationEventBooking_SelectBookerSummaryViewModel
 #End Region
 
 #Region " Notes "
-    <VSEditor(TableName:="tblConsultationEventBooking",
-              FieldName:="Notes",
+    <VSEditor("tblConsultationEventBooking",
+              "Notes",
               MaxLength:=4000)>
     Public Property Notes As String
         Get
@@ -673,8 +673,8 @@ Partial Public Class ConsultationEventBooking_SelectBookerSummaryViewModel
 #End Region
 
 #Region " PupilFirstName "
-    <VSEditor(TableName:="",
-              FieldName:="PupilFirstName",
+    <VSEditor("",
+              "PupilFirstName",
               MaxLength:=30)>
     Public Property PupilFirstName As String
         Get
@@ -740,8 +740,8 @@ Partial Public Class ConsultationEventBooking_SelectBookerSummaryViewModel
 #End Region
 
 #Region " PupilLastName "
-    <VSEditor(TableName:="",
-              FieldName:="PupilLastName",
+    <VSEditor("",
+              "PupilLastName",
               MaxLength:=30)>
     Public Property PupilLastName As String
         Get
@@ -807,8 +807,8 @@ Partial Public Class ConsultationEventBooking_SelectBookerSummaryViewModel
 #End Region
 
 #Region " SessionNo "
-    <VSEditor(TableName:="tblConsultationEventBooking",
-              FieldName:="SessionNo")>
+    <VSEditor("tblConsultationEventBooking",
+              "SessionNo")>
     Public Property SessionNo As Integer
         Get
             Dim Result As Integer
@@ -888,8 +888,8 @@ Partial Public Class ConsultationEventBooking_SelectBookerSummaryViewModel
             Return Result
         End Get
     End Property
-    <VSEditor(TableName:="tblDiary",
-              FieldName:="StartDateTime")>
+    <VSEditor("tblDiary",
+              "StartDateTime")>
     Public Property StartDateTime As System.DateTime
         Get
             Dim Result As System.DateTime
@@ -962,8 +962,8 @@ Partial Public Class ConsultationEventBooking_SelectBookerSummaryViewModel
 #End Region
 
 #Region " TuitionApplicant "
-    <VSEditor(TableName:="tblConsultationEventBooking",
-              FieldName:="TuitionApplicant")>
+    <VSEditor("tblConsultationEventBooking",
+              "TuitionApplicant")>
     Public Property TuitionApplicant As System.Guid
         Get
             Dim Result As System.Guid

@@ -197,7 +197,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
 					Return True
 				Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 					Select Case ViewMode
-						Case BaseViewModel.ViewModes.Standard
+						Case ViewModeEnum.Standard
 							' VB string "=" treats Nothing and "" as equal. So in Standard
 							' mode both a missing plan and an empty description hide the
 							' field.
@@ -301,7 +301,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
 					Return True
 				Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 					Select Case ViewMode
-						Case BaseViewModel.ViewModes.Standard
+						Case ViewModeEnum.Standard
 							' For Nullable(Of Guid), "Is Nothing" is true only when there is
 							' no value. A plan holding Guid.Empty still counts as filled and
 							' is shown.
@@ -355,7 +355,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
 					Return True
 				Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 					Select Case ViewMode
-						Case BaseViewModel.ViewModes.Standard
+						Case ViewModeEnum.Standard
 							' ContactCategory is a non-nullable Integer, so "= Nothing" here
 							' means "= 0". A plan whose category really is 0 is hidden in
 							' Standard mode, just like a missing plan.
@@ -407,7 +407,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
 					Return True
 				Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 					Select Case ViewMode
-						Case BaseViewModel.ViewModes.Standard
+						Case ViewModeEnum.Standard
 							If ActivityPlan_VenueID Is Nothing Then
 								Return False
 							Else
@@ -473,7 +473,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
 					Return True
 				Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 					Select Case ViewMode
-						Case BaseViewModel.ViewModes.Standard
+						Case ViewModeEnum.Standard
 							' For a DateTime, "= Nothing" compares with DateTime.MinValue. In
 							' Standard mode the start date is hidden only when there is no
 							' linked plan or the plan holds that minimum value.
@@ -543,7 +543,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
 					Return True
 				Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 					Select Case ViewMode
-						Case BaseViewModel.ViewModes.Standard
+						Case ViewModeEnum.Standard
 							' "Is Nothing" on the nullable date is true when there is no
 							' linked plan or the plan's end date is empty. Either way the
 							' field is hidden in Standard mode.
@@ -638,7 +638,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
 					Return True
 				Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 					Select Case ViewMode
-						Case BaseViewModel.ViewModes.Standard
+						Case ViewModeEnum.Standard
 							If ActivityPlan_GroupID Is Nothing Then
 								Return False
 							Else
@@ -687,7 +687,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
 					Return True
 				Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 					Select Case ViewMode
-						Case BaseViewModel.ViewModes.Standard
+						Case ViewModeEnum.Standard
 							If ActivityPlan_Audition Is Nothing Then
 								Return False
 							Else
@@ -736,7 +736,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
 					Return True
 				Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 					Select Case ViewMode
-						Case BaseViewModel.ViewModes.Standard
+						Case ViewModeEnum.Standard
 							If ActivityPlan_EventID Is Nothing Then
 								Return False
 							Else
@@ -785,7 +785,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
 					Return True
 				Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 					Select Case ViewMode
-						Case BaseViewModel.ViewModes.Standard
+						Case ViewModeEnum.Standard
 							If ActivityPlan_ExamSession Is Nothing Then
 								Return False
 							Else
@@ -966,7 +966,7 @@ Partial Public Class ConsultationEventServiceTypeViewModel
 					Return True
 				Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 					Select Case ViewMode
-						Case BaseViewModel.ViewModes.Standard
+						Case ViewModeEnum.Standard
 							If ActivityPlan_VATCode Is Nothing Then
 								Return False
 							Else

@@ -119,7 +119,7 @@ Partial Public Class ContactActivityViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' Check visibility
-                    If Me.ViewMode = BaseViewModel.BaseViewMode.View Then
+                    If Me.ViewMode = ViewModeEnum.View Then
                         ' In Visual Basic, comparing a Nothing string with "" gives True. In
                         ' view mode, both a null and an empty BCCMail hide the field.
                         If Me.BCCMail = "" Then
@@ -236,7 +236,7 @@ Partial Public Class ContactActivityViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' Check visibility
-                    If Me.ViewMode = BaseViewModel.BaseViewMode.View Then
+                    If Me.ViewMode = ViewModeEnum.View Then
                         ' In view mode, an unset stage hides the field. In every other mode it
                         ' is always shown.
                         If Not CampaignStage.HasValue Then
@@ -312,7 +312,7 @@ Partial Public Class ContactActivityViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' Check visibility
-                    If Me.ViewMode = BaseViewModel.BaseViewMode.View Then
+                    If Me.ViewMode = ViewModeEnum.View Then
                         ' A null or empty CCMail hides the field in view mode, because Nothing
                         ' compares equal to "".
                         If Me.CCMail = "" Then
@@ -436,7 +436,7 @@ Partial Public Class ContactActivityViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' Check visibility
-                    If Me.ViewMode = BaseViewModel.BaseViewMode.View Then
+                    If Me.ViewMode = ViewModeEnum.View Then
                         ' In view mode, an empty completion date hides the field. In every
                         ' other mode it is always shown.
                         If Not Completed.HasValue Then
@@ -511,8 +511,8 @@ Partial Public Class ContactActivityViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' Check visibility
                     Select Case Me.ViewMode
-                        Case BaseViewModel.BaseViewMode.Edit
-                        Case BaseViewModel.BaseViewMode.View
+                        Case ViewModeEnum.Edit
+                        Case ViewModeEnum.View
                     End Select
                     ' Unless user code decides otherwise, ContactActivity is shown in every
                     ' view mode, whether or not it holds a value.
@@ -631,7 +631,7 @@ Partial Public Class ContactActivityViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' Check visibility
-                    If Me.ViewMode = BaseViewModel.BaseViewMode.View Then
+                    If Me.ViewMode = ViewModeEnum.View Then
                         ' If ContactActivityType is Nothing, this comparison yields Nothing,
                         ' which If treats as False. A record with no type therefore stays
                         ' visible in view mode, and only the All value hides it.

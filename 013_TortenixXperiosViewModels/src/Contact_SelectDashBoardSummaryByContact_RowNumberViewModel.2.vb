@@ -37,7 +37,7 @@ Public Partial Class Contact_SelectDashBoardSummaryByContact_RowNumberViewModel
     ''' MaxLength matches the varchar(100) column, but the setter does not check the length
     ''' against it.
     ''' </summary>
-    <VSEditor(TableSource:="tblActivityPlan", ColumnSource:="ActivityPlanDsc", MaxLength:=100)>
+    <VSEditor("tblActivityPlan", "ActivityPlanDsc", MaxLength:=100)>
     Public Property ActivityPlanDsc As String    'varchar(100)
         Get
             If Bootstrapper.IsDesignMode Then
@@ -134,7 +134,7 @@ Public Partial Class Contact_SelectDashBoardSummaryByContact_RowNumberViewModel
 
 #Region "BookingTuitionApplicant"
 
-    <VSEditor(TableSource:="tblConsultationEventBooking", ColumnSource:="BookingTuitionApplicant")>
+    <VSEditor("tblConsultationEventBooking", "BookingTuitionApplicant")>
     Public Property BookingTuitionApplicant As Guid?    'uniqueidentifier
         Get
             If Bootstrapper.IsDesignMode Then
@@ -224,7 +224,7 @@ Public Partial Class Contact_SelectDashBoardSummaryByContact_RowNumberViewModel
 
 #Region "ConsultationEvent"
 
-    <VSEditor(TableSource:="tblConsultationEvent", ColumnSource:="ConsultationEvent")>
+    <VSEditor("tblConsultationEvent", "ConsultationEvent")>
     Public Property ConsultationEvent As Guid    'uniqueidentifier
         Get
             If Bootstrapper.IsDesignMode Then
@@ -301,7 +301,7 @@ Public Partial Class Contact_SelectDashBoardSummaryByContact_RowNumberViewModel
 
 #Region "ConsultationEventBooking"
 
-    <VSEditor(TableSource:="tblConsultationEventBooking", ColumnSource:="ConsultationEventBooking")>
+    <VSEditor("tblConsultationEventBooking", "ConsultationEventBooking")>
     Public Property ConsultationEventBooking As Guid?    'uniqueidentifier
         Get
             If Bootstrapper.IsDesignMode Then
@@ -382,7 +382,7 @@ Public Partial Class Contact_SelectDashBoardSummaryByContact_RowNumberViewModel
 
 #Region "ConsultationEventDsc"
 
-    <VSEditor(TableSource:="tblConsultationEvent", ColumnSource:="ConsultationEventDsc", MaxLength:=100)>
+    <VSEditor("tblConsultationEvent", "ConsultationEventDsc", MaxLength:=100)>
     Public Property ConsultationEventDsc As String    'varchar(100)
         Get
             If Bootstrapper.IsDesignMode Then
@@ -461,7 +461,7 @@ Public Partial Class Contact_SelectDashBoardSummaryByContact_RowNumberViewModel
 
 #Region "ConsultationEventSession"
 
-    <VSEditor(TableSource:="tblConsultationEventSession", ColumnSource:="ConsultationEventSession")>
+    <VSEditor("tblConsultationEventSession", "ConsultationEventSession")>
     Public Property ConsultationEventSession As Guid    'uniqueidentifier
         Get
             If Bootstrapper.IsDesignMode Then
@@ -536,7 +536,7 @@ Public Partial Class Contact_SelectDashBoardSummaryByContact_RowNumberViewModel
 
 #Region "Contact"
 
-    <VSEditor(TableSource:="tblTuitionApplicant", ColumnSource:="ContactID")>
+    <VSEditor("tblTuitionApplicant", "ContactID")>
     Public Property ContactID As Guid?    'uniqueidentifier
         Get
             If Bootstrapper.IsDesignMode Then
@@ -646,7 +646,7 @@ Public Partial Class Contact_SelectDashBoardSummaryByContact_RowNumberViewModel
 
     End Property
 
-    <VSEditor(TableSource:="tblConsultationEventBooking", ColumnSource:="ContactJoined")>
+    <VSEditor("tblConsultationEventBooking", "ContactJoined")>
     Public Property ContactJoined As Date?    'datetime
         Get
             If Bootstrapper.IsDesignMode Then
@@ -751,7 +751,7 @@ Public Partial Class Contact_SelectDashBoardSummaryByContact_RowNumberViewModel
 
     End Property
 
-    <VSEditor(TableSource:="tblConsultationEventBooking", ColumnSource:="DateBooked")>
+    <VSEditor("tblConsultationEventBooking", "DateBooked")>
     Public Property DateBooked As Date?    'datetime
         Get
             If Bootstrapper.IsDesignMode Then
@@ -851,7 +851,7 @@ Public Partial Class Contact_SelectDashBoardSummaryByContact_RowNumberViewModel
 
     End Property
 
-    <VSEditor(TableSource:="tblConsultationEvent", ColumnSource:="FromDate")>
+    <VSEditor("tblConsultationEvent", "FromDate")>
     Public Property FromDate As Date    'datetime
         Get
             If Bootstrapper.IsDesignMode Then
@@ -936,7 +936,7 @@ Public Partial Class Contact_SelectDashBoardSummaryByContact_RowNumberViewModel
 
 #Region "PupilFirstName"
 
-    <VSEditor(TableSource:="", ColumnSource:="PupilFirstName", MaxLength:=30)>
+    <VSEditor("", "PupilFirstName", MaxLength:=30)>
     Public Property PupilFirstName As String    'varchar(30)
         Get
             If Bootstrapper.IsDesignMode Then
@@ -1019,7 +1019,7 @@ Public Partial Class Contact_SelectDashBoardSummaryByContact_RowNumberViewModel
 
 #Region "PupilLastName"
 
-    <VSEditor(TableSource:="", ColumnSource:="PupilLastName", MaxLength:=30)>
+    <VSEditor("", "PupilLastName", MaxLength:=30)>
     Public Property PupilLastName As String    'varchar(30)
         Get
             If Bootstrapper.IsDesignMode Then
@@ -1098,7 +1098,7 @@ Public Partial Class Contact_SelectDashBoardSummaryByContact_RowNumberViewModel
 
 #Region "RowNumber"
 
-    <VSEditor(TableSource:="", ColumnSource:="RowNumber")>
+    <VSEditor("", "RowNumber")>
     Public Property RowNumber As Integer    'int
         Get
             ' The design-time RowNumber is 1, which is non-zero, so the field stays visible in
@@ -1196,7 +1196,7 @@ Public Partial Class Contact_SelectDashBoardSummaryByContact_RowNumberViewModel
 
     End Property
 
-    <VSEditor(TableSource:="tblConsultationEventSession", ColumnSource:="SessionFromDate")>
+    <VSEditor("tblConsultationEventSession", "SessionFromDate")>
     Public Property SessionFromDate As Date    'datetime
         Get
             If Bootstrapper.IsDesignMode Then
@@ -1281,7 +1281,7 @@ Public Partial Class Contact_SelectDashBoardSummaryByContact_RowNumberViewModel
 
 #Region "SessionNo"
 
-    <VSEditor(TableSource:="tblConsultationEventBooking", ColumnSource:="SessionNo")>
+    <VSEditor("tblConsultationEventBooking", "SessionNo")>
     Public Property SessionNo As Integer?    'int
         Get
             ' The design-time placeholder is 1, so SessionNo_Visible shows the field in the
@@ -1383,7 +1383,7 @@ Public Partial Class Contact_SelectDashBoardSummaryByContact_RowNumberViewModel
 
     End Property
 
-    <VSEditor(TableSource:="tblConsultationEventSession", ColumnSource:="SessionToDate")>
+    <VSEditor("tblConsultationEventSession", "SessionToDate")>
     Public Property SessionToDate As Date    'datetime
         Get
             If Bootstrapper.IsDesignMode Then
@@ -1484,7 +1484,7 @@ Public Partial Class Contact_SelectDashBoardSummaryByContact_RowNumberViewModel
 
     End Property
 
-    <VSEditor(TableSource:="tblDiary", ColumnSource:="StartDateTime")>
+    <VSEditor("tblDiary", "StartDateTime")>
     Public Property StartDateTime As Date?    'datetime
         Get
             If Bootstrapper.IsDesignMode Then
@@ -1567,7 +1567,7 @@ Public Partial Class Contact_SelectDashBoardSummaryByContact_RowNumberViewModel
 
 #Region "TeacherFirstName"
 
-    <VSEditor(TableSource:="tblContact", ColumnSource:="TeacherFirstName", MaxLength:=30)>
+    <VSEditor("tblContact", "TeacherFirstName", MaxLength:=30)>
     Public Property TeacherFirstName As String    'varchar(30)
         Get
             If Bootstrapper.IsDesignMode Then
@@ -1645,7 +1645,7 @@ Public Partial Class Contact_SelectDashBoardSummaryByContact_RowNumberViewModel
 
 #Region "TeacherID"
 
-    <VSEditor(TableSource:="tblDiary", ColumnSource:="TeacherID")>
+    <VSEditor("tblDiary", "TeacherID")>
     Public Property TeacherID As Guid    'uniqueidentifier
         Get
             If Bootstrapper.IsDesignMode Then
@@ -1721,7 +1721,7 @@ Public Partial Class Contact_SelectDashBoardSummaryByContact_RowNumberViewModel
 
 #Region "TeacherLastName"
 
-    <VSEditor(TableSource:="tblContact", ColumnSource:="TeacherLastName", MaxLength:=30)>
+    <VSEditor("tblContact", "TeacherLastName", MaxLength:=30)>
     Public Property TeacherLastName As String    'varchar(30)
         Get
             If Bootstrapper.IsDesignMode Then
@@ -1799,7 +1799,7 @@ Public Partial Class Contact_SelectDashBoardSummaryByContact_RowNumberViewModel
 
 #Region "TimeslotDuration"
 
-    <VSEditor(TableSource:="tblConsultationEvent", ColumnSource:="TimeslotDuration")>
+    <VSEditor("tblConsultationEvent", "TimeslotDuration")>
     Public Property TimeslotDuration As Integer    'int
         Get
             If Bootstrapper.IsDesignMode Then
@@ -1896,7 +1896,7 @@ Public Partial Class Contact_SelectDashBoardSummaryByContact_RowNumberViewModel
 
     End Property
 
-    <VSEditor(TableSource:="tblConsultationEvent", ColumnSource:="ToDate")>
+    <VSEditor("tblConsultationEvent", "ToDate")>
     Public Property ToDate As Date    'datetime
         Get
             If Bootstrapper.IsDesignMode Then
@@ -1977,7 +1977,7 @@ Public Partial Class Contact_SelectDashBoardSummaryByContact_RowNumberViewModel
 
 #Region "TuitionApplicant"
 
-    <VSEditor(TableSource:="tblTuitionApplicant", ColumnSource:="TuitionApplicant")>
+    <VSEditor("tblTuitionApplicant", "TuitionApplicant")>
     Public Property TuitionApplicant As Guid    'uniqueidentifier
         Get
             If Bootstrapper.IsDesignMode Then

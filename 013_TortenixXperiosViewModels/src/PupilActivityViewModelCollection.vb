@@ -924,7 +924,6 @@ Partial Public Class PupilActivityViewModelCollection : Inherits ListBaseViewMod
 #End Region
 
 #Region "Properities that determine which tab page is active"
-	Private _ParentVenueName As String
 
 #End Region
 
@@ -933,7 +932,6 @@ Partial Public Class PupilActivityViewModelCollection : Inherits ListBaseViewMod
 
 	Private m_AlwaysLoadDebtor As Boolean
 
-	Private _LoadingPupilActivitytList As Boolean
 
 
 #Region "Activity Date Sync Logic: Makes sure that a changed date in the Activty View filter by Date can be applied to all newly loaded records"
@@ -1123,9 +1121,6 @@ Partial Public Class PupilActivityViewModelCollection : Inherits ListBaseViewMod
 #End Region
 
 #Region "Primary Selected Item of the Primary PupilActivity"
-	Private _CurrentListSelectedItem As IPupilActivityViewModel
-	Private _AlumniGroupMemberListSelectedItem As IPupilActivityViewModel
-	Private _WaitingGroupMemberListSelectedItem As IPupilActivityViewModel
 
 #End Region
 

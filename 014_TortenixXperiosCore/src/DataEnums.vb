@@ -420,12 +420,24 @@ Public Class DataEnums
         ' Sync folder, Application (054) or Main (039).
         Application = XperiosAccount
         Main = XperiosAccount
+        ' V5 names the program's account after its product (Ensemble) and after what it stores in
+        ' each customer's Media folders (Media, TestData, TortenixSubscriberContent); a customer's
+        ' own attachments stand in the customer's private account.
+        Ensemble = XperiosAccount
+        Media = XperiosAccount
+        TestData = XperiosAccount
+        TortenixSubscriberContent = XperiosAccount
+        Customer = CustomerPrivateAccount
     End Enum
 
     Public Enum BlobCreateOptionEnum
         DoNotCreate = 0
         CreateAsPrivate = 1
         CreateAsPublic = 2
+        ' A save that replaces the blob creates the customer's container, private, where it is missing.
+        Overwrite = CreateAsPrivate
+        ReplaceIfExists = CreateAsPrivate
+        ReplaceAlways = CreateAsPrivate
     End Enum
 
     Public Enum PaymentProviderEnum
