@@ -71,7 +71,7 @@ Partial Public Class ConfigurationViewModel
 
                     ' All three branches return True. Without a user rule, this field is visible
                     ' in Add, Edit and every other view mode.
-                    Dim vm As Models.ViewModeEnum = ViewMode
+                    Dim vm As ViewModeEnum = ViewMode
                     If vm = ViewModeEnum.Add Then
                         Return True
                     ElseIf vm = ViewModeEnum.Edit Then
@@ -148,7 +148,7 @@ Partial Public Class ConfigurationViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
-                    Dim vm As Models.ViewModeEnum = ViewMode
+                    Dim vm As ViewModeEnum = ViewMode
                     If vm = ViewModeEnum.Add Then
                         ' In Add mode a count of 0 hides the field. Because the getter returns 0
                         ' when no record is loaded, the field also stays hidden in Add mode until
@@ -231,7 +231,7 @@ Partial Public Class ConfigurationViewModel
 
                     ' Boolean fields have no value-based rule. Without a user override this field
                     ' is always visible.
-                    Dim vm As Models.ViewModeEnum = ViewMode
+                    Dim vm As ViewModeEnum = ViewMode
                     If vm = ViewModeEnum.Add Then
                         Return True
                     ElseIf vm = ViewModeEnum.Edit Then
@@ -303,7 +303,7 @@ Partial Public Class ConfigurationViewModel
 
                     ' As with the other Boolean field, all branches show it unless a user rule
                     ' hides it.
-                    Dim vm As Models.ViewModeEnum = ViewMode
+                    Dim vm As ViewModeEnum = ViewMode
                     If vm = ViewModeEnum.Add Then
                         Return True
                     ElseIf vm = ViewModeEnum.Edit Then
@@ -373,7 +373,7 @@ Partial Public Class ConfigurationViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
-                    Dim vm As Models.ViewModeEnum = ViewMode
+                    Dim vm As ViewModeEnum = ViewMode
                     If vm = ViewModeEnum.Add Then
                         ' Same zero check as NoOfTerms: a due-days value of 0 hides the field, but
                         ' only in Add mode.
@@ -458,7 +458,7 @@ Partial Public Class ConfigurationViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
-                    Dim vm As Models.ViewModeEnum = ViewMode
+                    Dim vm As ViewModeEnum = ViewMode
                     If vm = ViewModeEnum.Add Then
                         ' The = comparison treats Nothing as equal to "". In Add mode the field is
                         ' therefore hidden both when the text is empty and when no record is
@@ -540,7 +540,7 @@ Partial Public Class ConfigurationViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
-                    Dim vm As Models.ViewModeEnum = ViewMode
+                    Dim vm As ViewModeEnum = ViewMode
                     If vm = ViewModeEnum.Add Then
                         ' Example: in Add mode, Term1 = 0 hides the field and Term1 = 30 shows it.
                         ' In Edit mode both values show.
@@ -616,7 +616,7 @@ Partial Public Class ConfigurationViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
-                    Dim vm As Models.ViewModeEnum = ViewMode
+                    Dim vm As ViewModeEnum = ViewMode
                     If vm = ViewModeEnum.Add Then
                         ' Zero hides the field in Add mode; Edit and other modes always show it.
                         If (OrganisationTerm2InvoiceDays = 0) Then
@@ -690,7 +690,7 @@ Partial Public Class ConfigurationViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
-                    Dim vm As Models.ViewModeEnum = ViewMode
+                    Dim vm As ViewModeEnum = ViewMode
                     If vm = ViewModeEnum.Add Then
                         ' Hidden in Add mode only while the value is 0.
                         If (OrganisationTerm3InvoiceDays = 0) Then
@@ -764,7 +764,7 @@ Partial Public Class ConfigurationViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
-                    Dim vm As Models.ViewModeEnum = ViewMode
+                    Dim vm As ViewModeEnum = ViewMode
                     If vm = ViewModeEnum.Add Then
                         ' Hidden in Add mode only while the value is 0.
                         If (OrganisationTerm4InvoiceDays = 0) Then
@@ -838,7 +838,7 @@ Partial Public Class ConfigurationViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
-                    Dim vm As Models.ViewModeEnum = ViewMode
+                    Dim vm As ViewModeEnum = ViewMode
                     If vm = ViewModeEnum.Add Then
                         ' Hidden in Add mode only while the value is 0.
                         If (OrganisationTerm5InvoiceDays = 0) Then
@@ -912,7 +912,7 @@ Partial Public Class ConfigurationViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
-                    Dim vm As Models.ViewModeEnum = ViewMode
+                    Dim vm As ViewModeEnum = ViewMode
                     If vm = ViewModeEnum.Add Then
                         ' Hidden in Add mode only while the value is 0. Because a missing record
                         ' also reads 0, the field is hidden in Add mode before a record is loaded.

@@ -24,7 +24,7 @@ Partial Public Class ConfigurationViewModel
         Set(value As KeyValuePair(Of Models.ConfigurationModel.PupilConsent2ServiceTypeCategoryGroupEnum, [String]))
             ' The grouping is stored as the enum's Integer value; for example, a member
             ' declared as 3 is stored as 3.
-            PupilConsent2ServiceTypeCategoryGroup = CType(value.Key, [Integer])
+            PupilConsent2ServiceTypeCategoryGroup = CType(value.Key, Integer)
         End Set
     End Property
 
@@ -42,7 +42,7 @@ Partial Public Class ConfigurationViewModel
             Return PupilConsent3ServiceTypeCategoryGroupEnums.Where(Function(x) x.Key = PupilConsent3ServiceTypeCategoryGroup).FirstOrDefault()
         End Get
         Set(value As KeyValuePair(Of Models.ConfigurationModel.PupilConsent3ServiceTypeCategoryGroupEnum, [String]))
-            PupilConsent3ServiceTypeCategoryGroup = CType(value.Key, [Integer])
+            PupilConsent3ServiceTypeCategoryGroup = CType(value.Key, Integer)
         End Set
     End Property
 
@@ -60,7 +60,7 @@ Partial Public Class ConfigurationViewModel
             Return PupilConsent4ServiceTypeCategoryGroupEnums.Where(Function(x) x.Key = PupilConsent4ServiceTypeCategoryGroup).FirstOrDefault()
         End Get
         Set(value As KeyValuePair(Of Models.ConfigurationModel.PupilConsent4ServiceTypeCategoryGroupEnum, [String]))
-            PupilConsent4ServiceTypeCategoryGroup = CType(value.Key, [Integer])
+            PupilConsent4ServiceTypeCategoryGroup = CType(value.Key, Integer)
         End Set
     End Property
 
@@ -78,7 +78,7 @@ Partial Public Class ConfigurationViewModel
             Return PupilConsent5ServiceTypeCategoryGroupEnums.Where(Function(x) x.Key = PupilConsent5ServiceTypeCategoryGroup).FirstOrDefault()
         End Get
         Set(value As KeyValuePair(Of Models.ConfigurationModel.PupilConsent5ServiceTypeCategoryGroupEnum, [String]))
-            PupilConsent5ServiceTypeCategoryGroup = CType(value.Key, [Integer])
+            PupilConsent5ServiceTypeCategoryGroup = CType(value.Key, Integer)
         End Set
     End Property
 
@@ -96,7 +96,7 @@ Partial Public Class ConfigurationViewModel
             Return PupilConsent6ServiceTypeCategoryGroupEnums.Where(Function(x) x.Key = PupilConsent6ServiceTypeCategoryGroup).FirstOrDefault()
         End Get
         Set(value As KeyValuePair(Of Models.ConfigurationModel.PupilConsent6ServiceTypeCategoryGroupEnum, [String]))
-            PupilConsent6ServiceTypeCategoryGroup = CType(value.Key, [Integer])
+            PupilConsent6ServiceTypeCategoryGroup = CType(value.Key, Integer)
         End Set
     End Property
 
@@ -114,10 +114,10 @@ Partial Public Class ConfigurationViewModel
             ' Key is converted to Integer to compare with the nullable stored value. When
             ' AllocatePaymentsOption is Nothing no comparison is True, so FirstOrDefault
             ' yields the default pair, whose Value is Nothing.
-            Return AllocatePaymentsOptionEnums.Where(Function(x) CType(x.Key, [Integer]) = AllocatePaymentsOption).FirstOrDefault()
+            Return AllocatePaymentsOptionEnums.Where(Function(x) CType(x.Key, Integer) = AllocatePaymentsOption).FirstOrDefault()
         End Get
         Set(value As KeyValuePair(Of Models.ConfigurationModel.AllocatePaymentsOptionEnum, [String]))
-            AllocatePaymentsOption = CType(value.Key, [Integer])
+            AllocatePaymentsOption = CType(value.Key, Integer)
         End Set
     End Property
 

@@ -504,8 +504,6 @@ Partial Public Class ConfigurationViewModel
 
 #Region "Members"
     Private Property LanguageViewModelCollection As LanguageViewModelCollection
-    Private Property EmailTemplateImage1MediaChanged As Boolean
-    Private Property EmailTemplateImage2MediaChanged As Boolean
     ''' <remarks>No Change Handler</remarks>
     Public Property CustomerViewModel() As CustomerViewModel
         Get

@@ -221,14 +221,6 @@ Partial Public Class ConfigurationViewModel
             Return XperiosLanguage.GetLanguageString(NameOf(ResourcesDsc_Label), "Manage Resources such as Instruments and Sheet Music")
         End Get
     End Property
-    Property ResourceUserCost As Integer
-        Get
-            Return _ResourceUserCost
-        End Get
-        Set(value As Integer)
-            _ResourceUserCost = value
-        End Set
-    End Property
 #End Region
 #Region " * ResourceImageStream"
     Public ReadOnly Property ResourceImageStream As IO.Stream
@@ -313,14 +305,6 @@ Partial Public Class ConfigurationViewModel
             Return XperiosLanguage.GetLanguageString(NameOf(AuditionDsc_Label), "Manage your Audition process")
         End Get
     End Property
-    Property AuditionUserCost As Integer
-        Get
-            Return _AuditionUserCost
-        End Get
-        Set(value As Integer)
-            _AuditionUserCost = value
-        End Set
-    End Property
 #End Region
     Public Property AuditionIsSelected As Boolean
         Get
@@ -362,14 +346,6 @@ Partial Public Class ConfigurationViewModel
         Get
             Return XperiosLanguage.GetLanguageString(NameOf(EventsDsc_Label), "Manage Events, Projects and Trips")
         End Get
-    End Property
-    Public Property EventsUserCost As Integer
-        Get
-            Return _EventsUserCost
-        End Get
-        Set(value As Integer)
-            _EventsUserCost = value
-        End Set
     End Property
 
     Public ReadOnly Property EventsImageStream As IO.Stream

@@ -27,7 +27,6 @@ Partial Public Class ConfigurationViewModel
 
 #Region "Top Level/Heading Labels"
 
-    Private _ResourceUserCost As Integer
 
     Private m_TuitionIsSelected As Boolean
     Private m_GroupIsSelected As Boolean
@@ -35,11 +34,9 @@ Partial Public Class ConfigurationViewModel
 
     Private m_ExamsIsSelected As Boolean
 
-    Private _AuditionUserCost As Integer
 
     Private m_AuditionIsSelected As Boolean
 
-    Private _EventsUserCost As Integer
 
     Private m_EventsIsSelected As Boolean
 

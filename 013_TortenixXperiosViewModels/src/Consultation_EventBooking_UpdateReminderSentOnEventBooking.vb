@@ -147,7 +147,7 @@ Public Class ConsultationEventBooking_UpdateReminderSentOnEventBookingViewModel
       Dim Desc As String = ""
       ' A user-defined label takes priority over the language string.
       If UserGetLabelDsc(NameOf(LinesUpdated), Desc) Then Return Desc
-      Return XperiosShared.XperiosLanguage.GetLanguageString(NameOf(LinesUpdated), "Lines Updated")
+      Return XperiosLanguage.GetLanguageString(NameOf(LinesUpdated), "Lines Updated")
     End Get
   End Property
 

@@ -1815,6 +1815,24 @@ Public Class TortenixCoreEnums
         TuitionSubsidy = 16
     End Enum
 
+    ' V5's invoice types, stored in the invoice's InvoiceType byte; the numbers are those that V5's
+    ' event payment shows ("Pupil Charge" 1, "Group Membership" 2, "Hire Charge" 3, ...).
+    Public Enum InvoiceTypeEnum
+        PupilCharge = 1
+        GroupMembership = 2
+        HireCharge = 3
+        Audition = 11
+        [Event] = 12
+        Study = 13
+        ExamsSessions = 15
+        Charge = PupilCharge
+        Group = GroupMembership
+        Hire = HireCharge
+        ExamSession = ExamsSessions
+        Sessions = ExamsSessions
+        AnnualFee = PupilCharge
+    End Enum
+
     Public Enum ItemLoadStatusEnum
         Unknown = 0
     End Enum

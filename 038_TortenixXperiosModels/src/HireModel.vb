@@ -41,6 +41,18 @@ Public Class HireModel
     <Runtime.Serialization.DataMember()> Public Property ProgressedNotification As DateTime? = Nothing
     <Runtime.Serialization.DataMember()> Public Property DeliveryOffered As Boolean = False
     <Runtime.Serialization.DataMember()> Public Property DepositRequired As Boolean = False
+    <Runtime.Serialization.DataMember()> Public Property LedgerCode As Guid? = Nothing
+    <Runtime.Serialization.DataMember()> Public Property HireAssignmentModels As List(Of HireAssignmentModel) = New List(Of HireAssignmentModel)
+
+    ''' <summary>
+    ''' Adds to the HireAssignmentModels collection.
+    ''' </summary>
+    Public Function AddHireAssignment() As HireAssignmentModel
+        Dim NewHireAssignment As New HireAssignmentModel
+        NewHireAssignment.HireID = HireID
+        HireAssignmentModels.Add(NewHireAssignment)
+        Return NewHireAssignment
+    End Function
 
     ''' <summary>
     ''' Returns the statements in run order: the table, then its indexes, then its sync

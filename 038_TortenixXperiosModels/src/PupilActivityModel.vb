@@ -148,6 +148,29 @@ Public Class PupilActivityModel
     Public Property Term4InvoiceLineID As System.Nullable(Of System.Guid) Implements IPupilActivityModel.Term4InvoiceLineID
     Public Property Term5InvoiceLineID As System.Nullable(Of System.Guid) Implements IPupilActivityModel.Term5InvoiceLineID
     Public Property Term6InvoiceLineID As System.Nullable(Of System.Guid) Implements IPupilActivityModel.Term6InvoiceLineID
+    ''' <summary>
+    ''' The activity's fee block, as the activity view models read and write it on their model
+    ''' (LKPupilActivityModel carries the same amounts for lookups).
+    ''' </summary>
+    Public Property Fee As Decimal
+    Public Property VATRate As Single
+    Public Property VATValue As Decimal
+    Public Property GoodsValue As Decimal
+    Public Property DiscountCodeAmt As Decimal
+    Public Property RemissionAmt As Decimal
+    Public Property SubsidyAmt As Decimal
+    Public Property SiblingDiscountType As String = ""
+    Public Property SiblingDiscountValue As Single
+    Public Property SiblingDiscount As Decimal
+    Public Property MultiDiscountType As String = ""
+    Public Property MultiDiscountValue As Single
+    Public Property MultiDiscount As Decimal
+    Public Property DepositAmt As Decimal
+    Public Property DepositDiscountCodeAmt As Decimal
+    Public Property DepositGoodsValue As Decimal
+    Public Property DepositVATValue As Decimal
+    Public Property DeliveryAmt As Decimal
+    Public Property DeliveryVATValue As Decimal
 
     ''' <summary>
     ''' Properties not set here keep their type defaults. ActivityRate, Subject, ExamBoardGrade,
