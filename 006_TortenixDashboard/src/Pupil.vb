@@ -219,4 +219,59 @@ Public Class Pupil
         Return Client.GetReportPupilProvisionLevelList(ConnectionKey, PupilProvision)
     End Function
 
+    ''' <summary>
+    ''' Returns "" when the pupil is valid, otherwise the message of the first check that fails.
+    ''' EthnicGroupSelected and Adult are the record card's check boxes: the ethnic group is needed
+    ''' only while its box is ticked, and only a pupil who is not an adult needs a date of birth.
+    ''' Nothing names count as blank, as VB compares Nothing equal to "".
+    ''' </summary>
+    Public Function ValidatePupil(tblPupil As tblPupil, EthnicGroupSelected As Boolean, Adult As Boolean) As String
+        If tblPupil.tblContact.FirstName = "" Then Return "Please enter the pupil's first name"
+        If tblPupil.tblContact.LastName = "" Then Return "Please enter the pupil's last name"
+        If EthnicGroupSelected AndAlso (Not tblPupil.EthnicGroup.HasValue OrElse tblPupil.EthnicGroup.Value = Guid.Empty) Then
+            Return "Please select the pupil's ethnic group"
+        End If
+        If Not Adult AndAlso Not tblPupil.tblContact.DOB.HasValue Then Return "Please enter the pupil's date of birth"
+        Return ""
+    End Function
+
+    ''' <summary>
+    ''' Fills blank fields of the new pupil from the existing record it is merged into and returns
+    ''' the new pupil, changed in place; values already set on the new record win. The pupil number
+    ''' of the existing record is kept, as the merged pupil is saved over it. The contact is merged
+    ''' separately (Contact.MergeContact).
+    ''' </summary>
+    Public Function MergeAPupil(tblPupilExisting As tblPupil, tblPupilNew As tblPupil) As tblPupil
+
+        If tblPupilNew.PupilNo = 0 Then tblPupilNew.PupilNo = tblPupilExisting.PupilNo
+
+        If tblPupilExisting.UPID <> "" AndAlso tblPupilNew.UPID = "" Then tblPupilNew.UPID = tblPupilExisting.UPID
+        If tblPupilExisting.Gender <> "" AndAlso tblPupilNew.Gender = "" Then tblPupilNew.Gender = tblPupilExisting.Gender
+        If tblPupilExisting.DietaryNeeds <> "" AndAlso tblPupilNew.DietaryNeeds = "" Then tblPupilNew.DietaryNeeds = tblPupilExisting.DietaryNeeds
+        If tblPupilExisting.MedicalNotes <> "" AndAlso tblPupilNew.MedicalNotes = "" Then tblPupilNew.MedicalNotes = tblPupilExisting.MedicalNotes
+        If tblPupilExisting.SEN <> "" AndAlso tblPupilNew.SEN = "" Then tblPupilNew.SEN = tblPupilExisting.SEN
+        If tblPupilExisting.EmergencyContactNo <> "" AndAlso tblPupilNew.EmergencyContactNo = "" Then tblPupilNew.EmergencyContactNo = tblPupilExisting.EmergencyContactNo
+
+        If tblPupilExisting.EthnicGroup.HasValue AndAlso Not tblPupilNew.EthnicGroup.HasValue Then tblPupilNew.EthnicGroup = tblPupilExisting.EthnicGroup
+        If tblPupilNew.Funding = Guid.Empty Then tblPupilNew.Funding = tblPupilExisting.Funding
+
+        ' Each parent comes over with its relationship type.
+        If tblPupilExisting.Parent1ContactID.HasValue AndAlso Not tblPupilNew.Parent1ContactID.HasValue Then
+            tblPupilNew.Parent1ContactID = tblPupilExisting.Parent1ContactID
+            tblPupilNew.Parent1RelationshipType = tblPupilExisting.Parent1RelationshipType
+        End If
+        If tblPupilExisting.Parent2ContactID.HasValue AndAlso Not tblPupilNew.Parent2ContactID.HasValue Then
+            tblPupilNew.Parent2ContactID = tblPupilExisting.Parent2ContactID
+            tblPupilNew.Parent2RelationshipType = tblPupilExisting.Parent2RelationshipType
+        End If
+
+        If tblPupilExisting.ConsentDate1.HasValue AndAlso Not tblPupilNew.ConsentDate1.HasValue Then tblPupilNew.ConsentDate1 = tblPupilExisting.ConsentDate1
+        If tblPupilExisting.ConsentDate2.HasValue AndAlso Not tblPupilNew.ConsentDate2.HasValue Then tblPupilNew.ConsentDate2 = tblPupilExisting.ConsentDate2
+        If tblPupilExisting.ConsentDate3.HasValue AndAlso Not tblPupilNew.ConsentDate3.HasValue Then tblPupilNew.ConsentDate3 = tblPupilExisting.ConsentDate3
+        If tblPupilExisting.ConsentDate4.HasValue AndAlso Not tblPupilNew.ConsentDate4.HasValue Then tblPupilNew.ConsentDate4 = tblPupilExisting.ConsentDate4
+
+        Return tblPupilNew
+
+    End Function
+
 End Class

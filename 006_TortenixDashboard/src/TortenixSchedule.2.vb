@@ -134,7 +134,8 @@ Partial Public Class TortenixSchedule
 
         ' Must be loaded before any doFormLayout call and before the UseCourses and UseSubjects
         ' checks below.
-        m_tblParameterEducation = Tortenix.CoreV4.ParameterEducation.tblParameterEducation(Tortenix.CoreV4.Common.ConnectionKey)
+        m_tblParameterEducation = ParameterEducation.tblParameterEducation(Tortenix.CoreV4.Common.ConnectionKey)
+        LookupAcademicYears()
 
         'Populate CurrentProvisionType with the first item from ProvisionTypes, if any provision types defined.
         If ProvisionTypes.Count = 1 Then

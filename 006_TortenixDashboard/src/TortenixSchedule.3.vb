@@ -221,7 +221,7 @@ Partial Public Class TortenixSchedule
                     Dim tblSchedule = tblProvision.tblSchedules(0)
                     Dim Duration As Integer = tblSchedule.Duration
                     Dim TotalSessions = tblProvision.tblSchedules.Sum(Function(o) o.NoOfSessions)
-                    Dim TotalDuration As Integer = (From o As tblSchedule In tblProvision.tblSchedules Select (o.NoOfSessions * o.Duration)).Sum
+                    Dim TotalDuration As Integer = (From o As tblSchedule In tblProvision.tblSchedules Select (CInt(o.NoOfSessions) * o.Duration)).Sum
 
                     Dim ChargeBasisDescription As String = ""
                     Dim Message As String = ""
@@ -291,6 +291,7 @@ Partial Public Class TortenixSchedule
         m_tblDiaryVenueList = New List(Of tblDiaryVenue)
         m_tblProvisionTypeList = New List(Of tblProvisionType)
         m_tblPupilWaitingListList = New List(Of tblPupilWaitingList)
+        m_ActivityPlanProvisionsInMemory = New List(Of Guid)
 
         m_tblCalendarExcludeDateList = New List(Of tblCalendarExcludeDate)
 

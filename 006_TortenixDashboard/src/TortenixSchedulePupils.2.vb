@@ -45,7 +45,7 @@ Partial Public Class TortenixSchedulePupils
         SetDateRange(fromDate, toDate)
 
         ' list of assessment results to choose from on the tuition grid
-        Using oAssessment As New DataProxy.ProxyV4.Assessment(Tortenix.CoreV4.Common.ConnectionKey)
+        Using oAssessment As New Assessment(Tortenix.CoreV4.Common.ConnectionKey)
             ' The lookup is loaded once per Initialise, and the Using block disposes the proxy
             ' afterwards.
             m_listAssessment = oAssessment.AssessmentLookup(False)

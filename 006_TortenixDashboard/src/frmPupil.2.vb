@@ -308,8 +308,8 @@ Partial Public Class frmPupil
             End If
 
             If Me.TabControl1.Tabs("Events").Selected Then
-                TortenixEvents1.DisplayForPupil(m_FunctionKey, ID, AddressOf ModifiedCallBack, AddressOf ShowPopupMenu)
-                TuitionLoaded = True
+                TortenixEvents1.DisplayForPupil(m_FunctionKey, ID, New dModifiedCallBack(AddressOf ModifiedCallBack), New dShowPopupMenu(AddressOf ShowPopupMenu))
+                EventsLoaded = True
             End If
 
             If Me.TabControl1.Tabs("Application").Selected Then
@@ -331,7 +331,7 @@ Partial Public Class frmPupil
             If Me.TabControl1.Tabs("HireLoan").Selected Then showHireDetails()
 
             If Me.TabControl1.Tabs("Exams").Selected Then
-                TortenixExam1.Display(m_FunctionKey, ID, AddressOf ModifiedCallBack, AddressOf ShowPopupMenu)
+                TortenixExam1.Display(m_FunctionKey, ID, New dModifiedCallBack(AddressOf ModifiedCallBack), New dShowPopupMenu(AddressOf ShowPopupMenu))
                 ExamsLoaded = True
             End If
             If Me.TabControl1.Tabs("pupilpayers").Selected Then

@@ -60,7 +60,7 @@ Imports Tortenix.CoreV4
     Friend WithEvents meSortCode As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
     Friend WithEvents UltraTabPageControl10 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
     Friend WithEvents TortenixResourceHireLoan1 As Tortenix.CoreV4.TortenixResourceHireLoan
-    Friend WithEvents TortenixSchedule1 As Tortenix.CoreV4.TortenixSchedule
+    Friend WithEvents TortenixSchedule1 As Tortenix.Dashboard.TortenixSchedule
     Friend WithEvents htmlBio As Tortenix.CoreV4.TortenixHTML
 
 #Region " Constants "

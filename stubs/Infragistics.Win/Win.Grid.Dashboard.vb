@@ -25,6 +25,7 @@ Namespace Infragistics.Win.UltraWinGrid
         OutlookDate = 10
         [Second] = 11
         [DateTime] = 12
+        FirstThreeCharacters = 13
     End Enum
 
     Public Enum SiblingRow
