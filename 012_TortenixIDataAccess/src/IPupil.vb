@@ -224,6 +224,16 @@ Public Interface IPupil
 
 #Region "External Pupil"
 
+	''' <summary>
+	''' Looks the pupil up in the customer's external pupil database (the DSN and view of the
+	''' education parameters) for the signed-in domain user. As with DoInternalPupilLookup only
+	''' the returned DataSet carries results back.
+	''' </summary>
+	<OperationContract()>
+	<Operation()>
+	<SvcErrorHandlerBehaviour()>
+	Function DoExternalPupilLookup(ConnectionKey As ConnectionContext, DomainLoginID As String, FirstName As String, LastName As String, DOB As Date, UPID As String, Gender As String, Postcode As String, ds As DataSet) As DataSet
+
 	<OperationContract()>
 	<Operation()>
 	<SvcErrorHandlerBehaviour()>
