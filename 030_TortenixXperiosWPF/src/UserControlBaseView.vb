@@ -4,7 +4,7 @@ Imports System.Windows.Annotations
 Imports Tortenix.Xperios.ViewModels
 
 Public Class UserControlBaseView
-    Inherits Controls.UserControl
+    Inherits System.Windows.Controls.UserControl
 
 #Region " Constructor "
 

@@ -258,6 +258,65 @@ Partial Public Class ucHTMLEditor
 
     End Sub
 
+    ' Text shown in the editor, for callers that name the content Text: it is put into Html.
+    Public Shared ReadOnly TextProperty As DependencyProperty =
+        DependencyProperty.Register(
+            "Text",
+            GetType(String),
+            GetType(ucHTMLEditor),
+            New FrameworkPropertyMetadata("", AddressOf OnTextChanged))
+
+    Public Property Text As String
+        Get
+            Return GetValue(TextProperty)
+        End Get
+        Set(value As String)
+            SetValue(TextProperty, value)
+        End Set
+    End Property
+
+    Private Shared Sub OnTextChanged(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
+        CType(d, ucHTMLEditor).Html = CType(e.NewValue, String)
+    End Sub
+
+    ' Folder of the editor's browser data; empty keeps the default folder under the local application data.
+    Public Shared ReadOnly DataDirectoryPathProperty As DependencyProperty =
+        DependencyProperty.Register("DataDirectoryPath", GetType(String), GetType(ucHTMLEditor), New FrameworkPropertyMetadata(""))
+
+    Public Property DataDirectoryPath As String
+        Get
+            Return GetValue(DataDirectoryPathProperty)
+        End Get
+        Set(value As String)
+            SetValue(DataDirectoryPathProperty, value)
+        End Set
+    End Property
+
+    ' Name of the file the edited text belongs to, and the length of the field that holds it, as the caller gives them.
+    Public Shared ReadOnly FileExtensionProperty As DependencyProperty =
+        DependencyProperty.Register("FileExtension", GetType(String), GetType(ucHTMLEditor), New FrameworkPropertyMetadata(""))
+
+    Public Property FileExtension As String
+        Get
+            Return GetValue(FileExtensionProperty)
+        End Get
+        Set(value As String)
+            SetValue(FileExtensionProperty, value)
+        End Set
+    End Property
+
+    Public Shared ReadOnly FieldLengthProperty As DependencyProperty =
+        DependencyProperty.Register("FieldLength", GetType(Integer), GetType(ucHTMLEditor), New FrameworkPropertyMetadata(0))
+
+    Public Property FieldLength As Integer
+        Get
+            Return GetValue(FieldLengthProperty)
+        End Get
+        Set(value As Integer)
+            SetValue(FieldLengthProperty, value)
+        End Set
+    End Property
+
     ' --- Controls Page Loaded
     Private Async Sub UserControl_Loaded(sender As Object, e As RoutedEventArgs) Handles MyBase.Loaded
 
@@ -270,6 +329,7 @@ Partial Public Class ucHTMLEditor
             Dim userDataFolder = IO.Path.Combine(
             Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData),
             "Tortenix.Xperios.WebView2")
+            If Not String.IsNullOrEmpty(DataDirectoryPath) Then userDataFolder = DataDirectoryPath
 
             Dim env = Await CoreWebView2Environment.CreateAsync(Nothing, userDataFolder)
 

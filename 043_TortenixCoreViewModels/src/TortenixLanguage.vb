@@ -16,12 +16,22 @@ Public Class TortenixLanguage
         End Get
     End Property
 
+    ''' <summary>
+    ''' Key to fallback text of each string the resources lacked; the windows' Ctrl+Shift+R copies
+    ''' them as resx entries and clears the list.
+    ''' </summary>
+    Public Shared ReadOnly Property MissingResources As New Dictionary(Of String, String)
+
     Public Shared Function GetLanguageString(Key As String, Fallback As String) As String
         Try
             Dim LanguageString As String = CoreResourceManager.GetString(Key)
-            If LanguageString Is Nothing Then Return Fallback
+            If LanguageString Is Nothing Then
+                MissingResources(Key) = Fallback
+                Return Fallback
+            End If
             Return LanguageString
         Catch ex As System.Resources.MissingManifestResourceException
+            MissingResources(Key) = Fallback
             Return Fallback
         End Try
     End Function
