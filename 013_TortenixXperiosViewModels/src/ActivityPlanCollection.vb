@@ -97,12 +97,12 @@ Partial Public Class ActivityPlanViewModelCollection
             Case "EditDiaryEntry"
                 ' The mode is not checked here. The schedule must be in activity view on tab 1
                 ' with a venue entry selected.
-                Return IsParentOnScheduleView AndAlso (CurrentListViewModel IsNot Nothing) AndAlso (CurrentListViewModel.ScheduleMode = ScheduleModeEnum.ActivityView) AndAlso (ActivityPlanSelectedTab = 1) AndAlso DiaryViewModelCollection IsNot Nothing AndAlso DiaryViewModelCollection.CurrentVenueListViewModel IsNot Nothing
+                Return IsParentOnScheduleView AndAlso (CurrentListViewModel IsNot Nothing) AndAlso (CurrentListViewModel.ScheduleMode = ActivityPlanViewModel.ScheduleModeEnum.ActivityView) AndAlso (ActivityPlanSelectedTab = 1) AndAlso DiaryViewModelCollection IsNot Nothing AndAlso DiaryViewModelCollection.CurrentVenueListViewModel IsNot Nothing
             Case "ViewActivity"
                 ' Exit Edit shows on tab 0 while editing, creating or editing recurrence. It also
                 ' shows on tab 1 whenever the schedule is not in activity view. Find-venue mode
                 ' shows it even outside the schedule view.
-                If (IsParentOnScheduleView AndAlso (((ActivityPlanSelectedTab = 0) AndAlso ((ActivityPlanMode = ActivityPlanModeEnum.EditMode) OrElse (ActivityPlanMode = ActivityPlanModeEnum.CreateMode) OrElse (ActivityPlanMode = ActivityPlanModeEnum.EditRecurrenceMode))) OrElse ((CurrentListViewModel IsNot Nothing) AndAlso (ActivityPlanSelectedTab = 1) AndAlso (Not (CurrentListViewModel.ScheduleMode = ScheduleModeEnum.ActivityView))))) Then
+                If (IsParentOnScheduleView AndAlso (((ActivityPlanSelectedTab = 0) AndAlso ((ActivityPlanMode = ActivityPlanModeEnum.EditMode) OrElse (ActivityPlanMode = ActivityPlanModeEnum.CreateMode) OrElse (ActivityPlanMode = ActivityPlanModeEnum.EditRecurrenceMode))) OrElse ((CurrentListViewModel IsNot Nothing) AndAlso (ActivityPlanSelectedTab = 1) AndAlso (Not (CurrentListViewModel.ScheduleMode = ActivityPlanViewModel.ScheduleModeEnum.ActivityView))))) Then
                     Return True
                 End If
                 Return ActivityPlanMode = ActivityPlanModeEnum.FindVenueMode

@@ -26,6 +26,7 @@ Partial Public Class ActivityPlanViewModel
 	Public Enum ScheduleModeEnum
 		ViewMode
 		EditMode
+		ActivityView = ViewMode
 	End Enum
 
 #End Region

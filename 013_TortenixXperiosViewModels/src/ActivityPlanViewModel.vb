@@ -891,4 +891,19 @@ Partial Public Class ActivityPlanViewModel
 
 #End Region
 
+#Region "Identity"
+
+    ''' <summary>
+    ''' True when this item stands for the given plan.
+    ''' </summary>
+    Public Function Existing(ActivityPlan As Guid) As Boolean
+        Return Me.ActivityPlan = ActivityPlan
+    End Function
+
+    Public Function Existing(Model As LKActivityPlanModel) As Boolean
+        Return Model IsNot Nothing AndAlso Existing(Model.ActivityPlan)
+    End Function
+
+#End Region
+
 End Class

@@ -36,7 +36,7 @@ Partial Public Class ActivityPlanViewModelCollection
         Dim ActivityPlanYearViewModel As ActivityPlanYearViewModel = Nothing
 
         Dim LKAcademicYearTermViewModel As LKAcademicYearViewModel = Nothing
-        LKAcademicYearTermViewModel = Me.AcademicYearLK.Where(Function(FInstance) FInstance.ID = Me.AcademicYear.AcademicYear).FirstOrDefault()
+        LKAcademicYearTermViewModel = Me.AcademicYearLK.Where(Function(FInstance) FInstance.ID = Me.AcademicYear).FirstOrDefault()
         ' If the current academic year is missing from the lookup, the year list is not
         ' reloaded, and the copy-or-default choice below uses whatever years are already
         ' loaded.

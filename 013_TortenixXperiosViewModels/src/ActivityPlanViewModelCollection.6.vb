@@ -29,16 +29,16 @@ Partial Public Class ActivityPlanViewModelCollection
             Case "Withdrawal"
                 Await LoadListLookupsAsync(VMActivityPlanListLookupEnum.LeaveReason)
             Case "ApplicationSortName"
-                PupilActivityViewModelCollection.ApplicationSortOrder = ApplicationSortOrderEnum.ApplcationName
+                PupilActivityViewModelCollection.ApplicationSortOrder = PupilActivityViewModelCollection.ApplicationSortOrderEnum.ApplcationName
 
             Case "ApplicationSortDate"
-                PupilActivityViewModelCollection.ApplicationSortOrder = ApplicationSortOrderEnum.ApplicationDate
+                PupilActivityViewModelCollection.ApplicationSortOrder = PupilActivityViewModelCollection.ApplicationSortOrderEnum.ApplicationDate
 
             Case "ApplicationSortActivity"
-                PupilActivityViewModelCollection.ApplicationSortOrder = ApplicationSortOrderEnum.ApplicationActivity
+                PupilActivityViewModelCollection.ApplicationSortOrder = PupilActivityViewModelCollection.ApplicationSortOrderEnum.ApplicationActivity
 
             Case "ApplicationSortTeacher"
-                PupilActivityViewModelCollection.ApplicationSortOrder = ApplicationSortOrderEnum.ApplicationTeacher
+                PupilActivityViewModelCollection.ApplicationSortOrder = PupilActivityViewModelCollection.ApplicationSortOrderEnum.ApplicationTeacher
         End Select
 
         ' Every handled case returns a reply with True. Only commands that match no case here

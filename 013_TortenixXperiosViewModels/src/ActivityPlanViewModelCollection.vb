@@ -904,4 +904,486 @@ Partial Public Class ActivityPlanViewModelCollection
 
 #End Region
 
+#Region "Schedule Owner, Mode and Options"
+
+    Public Property ScheduleOwnerID As Guid
+        Get
+            Return m_ScheduleOwnerID
+        End Get
+        Set(value As Guid)
+            If ChangePropertyValue(m_ScheduleOwnerID, value, "ScheduleOwnerID") Then RaisePropertyChanged("CalendarOwner")
+        End Set
+    End Property
+
+    Public Property ScheduleOwnerName As String
+        Get
+            Return m_ScheduleOwnerName
+        End Get
+        Set(value As String)
+            ChangePropertyValue(m_ScheduleOwnerName, value, "ScheduleOwnerName")
+        End Set
+    End Property
+
+    Public Property ScheduleOwnerType As XperiosEnums.ScheduleOwnerTypeEnum
+        Get
+            Return m_ScheduleOwnerType
+        End Get
+        Set(value As XperiosEnums.ScheduleOwnerTypeEnum)
+            ChangePropertyValue(m_ScheduleOwnerType, value, "ScheduleOwnerType")
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' The schedule resource id of the owner, in the form the diary entries carry as their
+    ''' OwningResourceId.
+    ''' </summary>
+    Public ReadOnly Property CalendarOwner As String
+        Get
+            Return ScheduleOwnerID.ToString.ToUpper
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' The academic year shown; GetFilteredList keeps only plans of this year, so a change
+    ''' refreshes the list.
+    ''' </summary>
+    Public Property AcademicYearNo As Integer
+        Get
+            Return m_AcademicYearNo
+        End Get
+        Set(value As Integer)
+            If ChangePropertyValue(m_AcademicYearNo, value, "AcademicYearNo") Then
+                RaisePropertyChanged("LKAcademicYearViewModel")
+                RaisePropertyChanged("AcademicYear")
+                RaisePropertyChanged("LKAcademicYearTermViewModelList")
+                RefreshCollectionList()
+            End If
+        End Set
+    End Property
+
+    Public Sub SetCurrentAcademicYearNo()
+        AcademicYearNo = XperiosViewModel.CurrentAcademicYearNo
+    End Sub
+
+    Public ReadOnly Property LKAcademicYearViewModel As LKAcademicYearViewModel
+        Get
+            If AcademicYearLK Is Nothing Then Return Nothing
+            Return AcademicYearLK.Where(Function(x) x.AcademicYearNo = AcademicYearNo).FirstOrDefault
+        End Get
+    End Property
+
+    Public ReadOnly Property AcademicYear As Guid
+        Get
+            Dim lkYear = LKAcademicYearViewModel
+            Return If(lkYear Is Nothing, Guid.Empty, lkYear.ID)
+        End Get
+    End Property
+
+    Public ReadOnly Property LKAcademicYearTermViewModelList As List(Of LKAcademicYearTermViewModel)
+        Get
+            If AcademicYearTermLK Is Nothing Then Return New List(Of LKAcademicYearTermViewModel)
+            Dim yearID = AcademicYear
+            Return AcademicYearTermLK.Where(Function(x) x.AcademicYear = yearID).OrderBy(Function(x) x.TermNo).ToList
+        End Get
+    End Property
+
+    Public Property ActivityPlanMode As ActivityPlanModeEnum
+        Get
+            Return m_ActivityPlanMode
+        End Get
+        Set(value As ActivityPlanModeEnum)
+            ChangePropertyValue(m_ActivityPlanMode, value, "ActivityPlanMode")
+        End Set
+    End Property
+
+    Public Property ActivityPlanSelectedTab As Integer
+        Get
+            Return m_ActivityPlanSelectedTab
+        End Get
+        Set(value As Integer)
+            ChangePropertyValue(m_ActivityPlanSelectedTab, value, "ActivityPlanSelectedTab")
+        End Set
+    End Property
+
+    Public Property ActivityPlanDisplayType As ActivityPlanDisplayTypeEnum
+        Get
+            Return m_ActivityPlanDisplayType
+        End Get
+        Set(value As ActivityPlanDisplayTypeEnum)
+            ChangePropertyValue(m_ActivityPlanDisplayType, value, "ActivityPlanDisplayType")
+        End Set
+    End Property
+
+    Public Property ApplicationsDisplayType As ApplicationsDisplayTypeEnum
+        Get
+            Return m_ApplicationsDisplayType
+        End Get
+        Set(value As ApplicationsDisplayTypeEnum)
+            ChangePropertyValue(m_ApplicationsDisplayType, value, "ApplicationsDisplayType")
+        End Set
+    End Property
+
+    Public Property ApplicationsVisible As Boolean
+        Get
+            Return m_ApplicationsVisible
+        End Get
+        Set(value As Boolean)
+            ChangePropertyValue(m_ApplicationsVisible, value, "ApplicationsVisible")
+        End Set
+    End Property
+
+    Public Property NewActivityPlanViewModel As ActivityPlanViewModel
+        Get
+            Return m_NewActivityPlanViewModel
+        End Get
+        Set(value As ActivityPlanViewModel)
+            ChangePropertyValue(m_NewActivityPlanViewModel, value, "NewActivityPlanViewModel")
+        End Set
+    End Property
+
+    Public Property EditDiaryInfoViewModel As EditDiaryInfoViewModel
+        Get
+            Return m_EditDiaryInfoViewModel
+        End Get
+        Set(value As EditDiaryInfoViewModel)
+            ChangePropertyValue(m_EditDiaryInfoViewModel, value, "EditDiaryInfoViewModel")
+        End Set
+    End Property
+
+    Public Property LKContactViewModelCollection As LKContactViewModelCollection
+        Get
+            Return m_LKContactViewModelCollection
+        End Get
+        Set(value As LKContactViewModelCollection)
+            ChangePropertyValue(m_LKContactViewModelCollection, value, "LKContactViewModelCollection")
+        End Set
+    End Property
+
+    Public Property ActivityPlansLoading As Boolean
+        Get
+            Return m_ActivityPlansLoading
+        End Get
+        Set(value As Boolean)
+            ChangePropertyValue(m_ActivityPlansLoading, value, "ActivityPlansLoading")
+        End Set
+    End Property
+
+    Public Property ApplyChangeToAllFollowing As Boolean
+        Get
+            Return m_ApplyChangeToAllFollowing
+        End Get
+        Set(value As Boolean)
+            ChangePropertyValue(m_ApplyChangeToAllFollowing, value, "ApplyChangeToAllFollowing")
+        End Set
+    End Property
+
+    Public ReadOnly Property ServiceTypeTuitionFilter As List(Of ServiceTypeModel.ServiceTypeCategoryEnum)
+        Get
+            Return _ServiceTypeTuitionFilter
+        End Get
+    End Property
+
+    Public Property TeacherInvolementYears As List(Of KeyValuePair(Of Guid, Guid))
+        Get
+            Return _TeacherInvolementYears
+        End Get
+        Set(value As List(Of KeyValuePair(Of Guid, Guid)))
+            _TeacherInvolementYears = value
+        End Set
+    End Property
+
+    Public Property WaitingListViewModelCollection As TuitionApplicantViewModelCollection
+        Get
+            Return m_WaitingListViewModelCollection
+        End Get
+        Set(value As TuitionApplicantViewModelCollection)
+            ChangePropertyValue(m_WaitingListViewModelCollection, value, "WaitingListViewModelCollection")
+        End Set
+    End Property
+
+    Public Property SLAViewModelCollection As SLAViewModelCollection
+        Get
+            Return m_SLAViewModelCollection
+        End Get
+        Set(value As SLAViewModelCollection)
+            ChangePropertyValue(m_SLAViewModelCollection, value, "SLAViewModelCollection")
+        End Set
+    End Property
+
+    Public Property SelectedTimeRange As DateRange
+        Get
+            Return m_SelectedTimeRange
+        End Get
+        Set(value As DateRange)
+            ChangePropertyValue(m_SelectedTimeRange, value, "SelectedTimeRange")
+        End Set
+    End Property
+
+    Public Property SelectedActivity As DiaryViewModel
+        Get
+            Return m_SelectedActivity
+        End Get
+        Set(value As DiaryViewModel)
+            ChangePropertyValue(m_SelectedActivity, value, "SelectedActivity")
+        End Set
+    End Property
+
+    Public Property ScheduleResources As ObservableCollection(Of ScheduleResource)
+        Get
+            Return m_ScheduleResources
+        End Get
+        Set(value As ObservableCollection(Of ScheduleResource))
+            ChangePropertyValue(m_ScheduleResources, value, "ScheduleResources")
+        End Set
+    End Property
+
+    Public Property ScheduleCalendars As ObservableCollection(Of ScheduleResourceCalendar)
+        Get
+            Return m_ScheduleCalendars
+        End Get
+        Set(value As ObservableCollection(Of ScheduleResourceCalendar))
+            ChangePropertyValue(m_ScheduleCalendars, value, "ScheduleCalendars")
+        End Set
+    End Property
+
+    Public Property AllowAppointmentEdit As Boolean
+        Get
+            Return m_AllowAppointmentEdit
+        End Get
+        Set(value As Boolean)
+            ChangePropertyValue(m_AllowAppointmentEdit, value, "AllowAppointmentEdit")
+        End Set
+    End Property
+
+    Public Property ShowOptions As Boolean
+        Get
+            Return m_ShowOptions
+        End Get
+        Set(value As Boolean)
+            ChangePropertyValue(m_ShowOptions, value, "ShowOptions")
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' The diary options (view and timeslot) mark OptionsModified when they change, so that
+    ''' SaveDiaryOptions has something to store.
+    ''' </summary>
+    Public Property ScheduleViewOption As ScheduleViewOptionEnum
+        Get
+            Return m_ScheduleViewOption
+        End Get
+        Set(value As ScheduleViewOptionEnum)
+            If ChangePropertyValue(m_ScheduleViewOption, value, "ScheduleViewOption") Then OptionsModified = True
+        End Set
+    End Property
+
+    Public Property TimeslotInterval As TimeSpan
+        Get
+            Return m_TimeslotInterval
+        End Get
+        Set(value As TimeSpan)
+            If ChangePropertyValue(m_TimeslotInterval, value, "TimeslotInterval") Then
+                RaisePropertyChanged("TimeslotIntervalOption")
+                OptionsModified = True
+            End If
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' The timeslot in whole minutes, as the user model stores it.
+    ''' </summary>
+    Public Property TimeslotIntervalOption As Integer
+        Get
+            Return CInt(TimeslotInterval.TotalMinutes)
+        End Get
+        Set(value As Integer)
+            TimeslotInterval = New TimeSpan(0, value, 0)
+        End Set
+    End Property
+
+    Public Property OptionsModified As Boolean
+        Get
+            Return m_OptionsModified
+        End Get
+        Set(value As Boolean)
+            ChangePropertyValue(m_OptionsModified, value, "OptionsModified")
+        End Set
+    End Property
+
+#End Region
+
+#Region "Loading, Saving and Export"
+
+    ''' <summary>
+    ''' The help timer's callback: shows the popup while help is enabled.
+    ''' </summary>
+    Private Sub DoHelpPopup(state As Object)
+        ShowHelpPopup = HelpPopupEnabled
+    End Sub
+
+    ''' <summary>
+    ''' Hands this list to the Excel manager; a failure comes back in the reply.
+    ''' </summary>
+    Public Function ExcelExport() As ServerReplyContext
+        Dim reply As New ServerReplyContext
+        Try
+            ExportGridToExcel(Me)
+        Catch ex As Exception
+            reply.SetError("Excel", ex, "ExcelExport")
+        End Try
+        Return reply
+    End Function
+
+    ''' <summary>
+    ''' Loads the plans of the schedule owner, by the kind of owner.
+    ''' </summary>
+    Private Async Function LoadActivityPlanDataAsync() As Task(Of ServerReplyContext)
+        Select Case ScheduleOwnerType
+            Case XperiosEnums.ScheduleOwnerTypeEnum.Teacher
+                Return Await GetActivityPlanLookupsForTeacherAsync(ScheduleOwnerID)
+            Case XperiosEnums.ScheduleOwnerTypeEnum.Group
+                Return Await GetActivityPlanLookupsForGroupAsync(ScheduleOwnerID)
+            Case XperiosEnums.ScheduleOwnerTypeEnum.Event
+                Return Await GetActivityPlanLookupsForEventAsync(ScheduleOwnerID)
+            Case XperiosEnums.ScheduleOwnerTypeEnum.School, XperiosEnums.ScheduleOwnerTypeEnum.Centre
+                Return Await GetActivityPlanLookupsForVenueAsync(ScheduleOwnerID)
+        End Select
+        Return New ServerReplyContext
+    End Function
+
+    ''' <summary>
+    ''' As GetActivityPlanLookupsForVenueAsync, for the plans a teacher is diarised on; the years
+    ''' each plan involves the teacher in are kept for the list filter.
+    ''' </summary>
+    Public Async Function GetActivityPlanLookupsForTeacherAsync(TeacherID As Guid) As Task(Of ServerReplyContext)
+        If ActivityPlansLoaded.Contains(TeacherID) Then Return New ServerReplyContext
+
+        Me.ActivityPlansLoading = True
+        Me.SetCurrentAcademicYearNo()
+
+        Using proxy As New ActivityPlanProxy
+            Dim years = Await proxy.ActivityPlanLookupTeacherYearsAsync(TeacherID)
+            If Not years.Success Then Return years.ToServerReplyContext
+            Me.TeacherInvolementYears = years.ObjectList
+
+            Dim svr = Await proxy.ActivityPlanLookupByTeacherIDAsync(TeacherID)
+            If Not svr.Success Then Return svr.ToServerReplyContext
+            Await AddActivityPlanLookupsAsync(svr.ModelList)
+        End Using
+
+        Me.ActivityPlansLoading = False
+        Me.ActivityPlansLoaded.Add(TeacherID)
+        Return New ServerReplyContext
+    End Function
+
+    Public Async Function GetActivityPlanLookupsForGroupAsync(GroupID As Guid) As Task(Of ServerReplyContext)
+        If ActivityPlansLoaded.Contains(GroupID) Then Return New ServerReplyContext
+
+        Me.ActivityPlansLoading = True
+        Me.SetCurrentAcademicYearNo()
+
+        Dim svr = Await New ActivityPlanProxy().ActivityPlanLookupByGroupIDAsync(GroupID)
+        If Not svr.Success Then Return svr.ToServerReplyContext
+        Await AddActivityPlanLookupsAsync(svr.ModelList)
+
+        Me.ActivityPlansLoading = False
+        Me.ActivityPlansLoaded.Add(GroupID)
+        Return New ServerReplyContext
+    End Function
+
+    Public Async Function GetActivityPlanLookupsForEventAsync(EventID As Guid) As Task(Of ServerReplyContext)
+        If ActivityPlansLoaded.Contains(EventID) Then Return New ServerReplyContext
+
+        Me.ActivityPlansLoading = True
+        Me.SetCurrentAcademicYearNo()
+
+        Dim svr = Await New ActivityPlanProxy().ActivityPlanLookupByEventIDAsync(EventID)
+        If Not svr.Success Then Return svr.ToServerReplyContext
+        Await AddActivityPlanLookupsAsync(svr.ModelList)
+
+        Me.ActivityPlansLoading = False
+        Me.ActivityPlansLoaded.Add(EventID)
+        Return New ServerReplyContext
+    End Function
+
+    ''' <summary>
+    ''' Adds a view model for each plan not yet listed, loads each plan's summary and refreshes
+    ''' the list.
+    ''' </summary>
+    Private Async Function AddActivityPlanLookupsAsync(ModelList As IEnumerable(Of LKActivityPlanModel)) As Task
+        For Each model As LKActivityPlanModel In ModelList
+            Dim vm As ActivityPlanViewModel = Me.VmList.Where(Function(x) x.Existing(model)).FirstOrDefault
+
+            If vm Is Nothing Then
+                Dim lk As New LKActivityPlanViewModel With {.LKActivityPlanModel = model}
+                vm = New ActivityPlanViewModel(Me, True, Nothing, lk, False)
+            End If
+
+            Await vm.LoadActivityPlanSummaryAsync
+        Next
+
+        Me.RefreshCollectionList()
+    End Function
+
+    ''' <summary>
+    ''' Saves the plans that ObjectStateAction selects, running the item hooks before and after,
+    ''' and refreshes their lookup records. Any failing step returns at once.
+    ''' </summary>
+    Public Async Function UpdateListAsync(Optional ObjectStateAction As ObjectStateActionEnum = ObjectStateActionEnum.All) As Task(Of ServerReplyContext)
+        Dim ReplyContext As New ServerReplyContext
+        Dim Proxy As New ActivityPlanProxy(UseMaster, False)
+
+        For Each ViewModel As ActivityPlanViewModel In VmList
+            ReplyContext = Await ViewModel.BeforeUpdateProcessUserCodeAsync
+            If Not ReplyContext.Success Then Return ReplyContext
+        Next
+
+        For Each ViewModel As ActivityPlanViewModel In VmList.Where(Function(x) x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.IsUpdateRequired(ObjectStateAction))
+            ReplyContext = Await ViewModel.BeforeUpdateUserCodeAsync
+            If Not ReplyContext.Success Then Return ReplyContext
+        Next
+
+        Dim ModelList = VmList.Where(Function(x) x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.IsUpdateRequired(ObjectStateAction)).Select(Function(x) x.ItemModel).ToList()
+
+        If ModelList.Count > 0 Then
+            ReplyContext = Await Proxy.UpdateActivityPlanModelListAsync(ModelList)
+            If Not ReplyContext.Success Then Return ReplyContext
+
+            For Each ViewModel In VmList.Where(Function(x) x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.WasAddedOrModified)
+                Dim LookupReplyContext = Await Proxy.ActivityPlanLookupItemAsync(ViewModel.ActivityPlan)
+                If LookupReplyContext.Success AndAlso ViewModel.LKActivityPlanViewModel IsNot Nothing AndAlso LookupReplyContext.Model IsNot Nothing Then
+                    ViewModel.LKActivityPlanViewModel.LKActivityPlanModel = LookupReplyContext.Model
+                End If
+            Next
+
+            For Each ViewModel As ActivityPlanViewModel In VmList.Where(Function(x) x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.WasAddedOrModifiedOrDeleted)
+                ReplyContext = Await ViewModel.AfterUpdateUserCodeAsync
+                If Not ReplyContext.Success Then Return ReplyContext
+            Next
+
+            If RootViewModel IsNot Nothing Then
+                RootViewModel.UpdateProgress += 1
+            End If
+        End If
+
+        For Each ViewModel As ActivityPlanViewModel In VmList
+            ReplyContext = Await ViewModel.AfterUpdateProcessUserCodeAsync()
+            If Not ReplyContext.Success Then
+                ViewModel.Modified = False
+                Return ReplyContext
+            End If
+        Next
+
+        For Each ViewModel As ActivityPlanViewModel In VmList.Where(Function(x) x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.IsUpdateRequired(ObjectStateAction)).ToList
+            ViewModel.ItemModel.AcceptAllChanges()
+            If ViewModel.ItemModel.ObjectState = ObjectStateEnum.Deleted Then
+                VmList.Remove(ViewModel)
+            End If
+        Next
+
+        Return ReplyContext
+    End Function
+
+#End Region
+
 End Class

@@ -189,7 +189,7 @@ Public Class ActivityPlan_DeleteLessonViewModel
 
 #Region "VM Property Error Message"
 
-    <VSEditor(MaxLength:=1)>
+    <VSEditor("", "ErrorMessage", MaxLength:=1)>
     Public Property ErrorMessage() As String
         Get
             ' Sample text so the designer shows something without a model.
@@ -283,7 +283,7 @@ Public Class ActivityPlan_DeleteLessonViewModel
 
 #Region "VM Property Error Number"
 
-    <VSEditor()>
+    <VSEditor("", "ErrorNumber")>
     Public Property ErrorNumber() As Integer
         Get
             If Bootstrapper.IsDesignMode Then Return 1 'Use this to set up some sample designtime data

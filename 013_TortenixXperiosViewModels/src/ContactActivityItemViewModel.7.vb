@@ -29,7 +29,7 @@ Partial Public Class ContactActivityItemViewModel
         End Get
     End Property
 
-    <VSEditor(VSType:="", Caption:="CustomerArchive")>
+    <VSEditor("", "CustomerArchive")>
     Public ReadOnly Property ContactID_CustomerArchive As Boolean
         Get
             ' Design mode returns a placeholder without reading ContactID_ContactLK.
@@ -82,7 +82,7 @@ Partial Public Class ContactActivityItemViewModel
     ''' <summary>
     ''' MaxLength 30 limits the editor. The value itself comes unchanged from the linked contact.
     ''' </summary>
-    <VSEditor(VSType:="", Caption:="AccountNo", MaxLength:=30)>
+    <VSEditor("", "AccountNo", MaxLength:=30)>
     Public ReadOnly Property ContactID_AccountNo As String
         Get
             If Bootstrapper.IsDesignMode = True Then
@@ -132,7 +132,7 @@ Partial Public Class ContactActivityItemViewModel
 
 #Region "CustomerNo"
 
-    <VSEditor(VSType:="", Caption:="CustomerNo")>
+    <VSEditor("", "CustomerNo")>
     Public ReadOnly Property ContactID_CustomerNo As Integer
         Get
             If Bootstrapper.IsDesignMode = True Then
@@ -181,7 +181,7 @@ Partial Public Class ContactActivityItemViewModel
 
 #Region "SchoolArea"
 
-    <VSEditor(VSType:="tblSchool", Caption:="SchoolArea")>
+    <VSEditor("tblSchool", "SchoolArea")>
     Public ReadOnly Property ContactID_SchoolArea As Guid?
         Get
             If Bootstrapper.IsDesignMode = True Then
@@ -232,7 +232,7 @@ Partial Public Class ContactActivityItemViewModel
 
 #Region "CentreArea"
 
-    <VSEditor(VSType:="tblSchool", Caption:="CentreArea")>
+    <VSEditor("tblSchool", "CentreArea")>
     Public ReadOnly Property ContactID_CentreArea As Guid?
         Get
             If Bootstrapper.IsDesignMode = True Then
@@ -279,7 +279,7 @@ Partial Public Class ContactActivityItemViewModel
 
 #Region "TeacherArea"
 
-    <VSEditor(VSType:="tblSchool", Caption:="TeacherArea")>
+    <VSEditor("tblSchool", "TeacherArea")>
     Public ReadOnly Property ContactID_TeacherArea As Guid?
         Get
             If Bootstrapper.IsDesignMode = True Then
@@ -329,7 +329,7 @@ Partial Public Class ContactActivityItemViewModel
     ''' <summary>
     ''' MaxLength 100 limits the editor only. The value is read through from the linked contact.
     ''' </summary>
-    <VSEditor(VSType:="", Caption:="SchoolName", MaxLength:=100)>
+    <VSEditor("", "SchoolName", MaxLength:=100)>
     Public ReadOnly Property ContactID_SchoolName As String
         Get
             If Bootstrapper.IsDesignMode = True Then

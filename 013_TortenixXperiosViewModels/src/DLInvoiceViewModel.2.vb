@@ -862,7 +862,7 @@ Partial Public Class DLInvoiceViewModel
 
         ' Me.ItemModel.ID is read before the call, so a Nothing ItemModel throws here at once
         ' rather than through the returned task.
-        GetItemAsync = ViewModelHelper.GetItemAsync_Main(Me.ItemModel, IncludeDependantsMask, Me.Label, Me.ItemModel.ID)
+        GetItemAsync = ViewModelHelper.GetItemAsync_Main(Me.ItemModel, IncludeDependantsMask, Me.Label, Me.ItemModel.TransID)
 
     End Function
 

@@ -227,7 +227,7 @@ Public Class DLInvoiceViewModelCollection
       For Each LookupItem In serverReply.ModelList
         ' The duplicate check runs only when appending. After a clear the list starts empty, so
         ' IDs already loaded by an earlier call are the only ones skipped.
-        If ClearList = False AndAlso (Me.VmList.Any(Function(x As DLInvoiceViewModel) x.ItemModel.ID = LookupItem.ID)) = True Then Continue For
+        If ClearList = False AndAlso (Me.VmList.Any(Function(x As DLInvoiceViewModel) x.ItemModel.TransID = LookupItem.ID)) = True Then Continue For
         Dim LKDLInvoice = New LKDLInvoiceViewModel With {.LKDLInvoiceModel = LookupItem}
         Dim DLInvoiceVM = New DLInvoiceViewModel(Me, True, Nothing, LKDLInvoice)
         Await DLInvoiceVM.InitialiseDataloadAsync()
@@ -244,7 +244,7 @@ Public Class DLInvoiceViewModelCollection
       If serverReply.Success = False Then Return serverReply.ToServerReplyContext
 
       For Each LookupItem In serverReply.ModelList
-        If ClearList = False AndAlso (Me.VmList.Any(Function(x As DLInvoiceViewModel) x.ItemModel.ID = LookupItem.ID)) = True Then Continue For
+        If ClearList = False AndAlso (Me.VmList.Any(Function(x As DLInvoiceViewModel) x.ItemModel.TransID = LookupItem.ID)) = True Then Continue For
         Dim LKDLInvoice = New LKDLInvoiceViewModel With {.LKDLInvoiceModel = LookupItem}
         Dim DLInvoiceVM = New DLInvoiceViewModel(Me, True, Nothing, LKDLInvoice)
         Await DLInvoiceVM.InitialiseDataloadAsync()
@@ -261,7 +261,7 @@ Public Class DLInvoiceViewModelCollection
       If serverReply.Success = False Then Return serverReply.ToServerReplyContext
 
       For Each LookupItem In serverReply.ModelList
-        If ClearList = False AndAlso (Me.VmList.Any(Function(x As DLInvoiceViewModel) x.ItemModel.ID = LookupItem.ID)) = True Then Continue For
+        If ClearList = False AndAlso (Me.VmList.Any(Function(x As DLInvoiceViewModel) x.ItemModel.TransID = LookupItem.ID)) = True Then Continue For
         Dim LKDLInvoice = New LKDLInvoiceViewModel With {.LKDLInvoiceModel = LookupItem}
         Dim DLInvoiceVM = New DLInvoiceViewModel(Me, True, Nothing, LKDLInvoice)
         Await DLInvoiceVM.InitialiseDataloadAsync()
@@ -278,7 +278,7 @@ Public Class DLInvoiceViewModelCollection
       If serverReply.Success = False Then Return serverReply.ToServerReplyContext
 
       For Each LookupItem In serverReply.ModelList
-        If ClearList = False AndAlso (Me.VmList.Any(Function(x As DLInvoiceViewModel) x.ItemModel.ID = LookupItem.ID)) = True Then Continue For
+        If ClearList = False AndAlso (Me.VmList.Any(Function(x As DLInvoiceViewModel) x.ItemModel.TransID = LookupItem.ID)) = True Then Continue For
         Dim LKDLInvoice = New LKDLInvoiceViewModel With {.LKDLInvoiceModel = LookupItem}
         Dim DLInvoiceVM = New DLInvoiceViewModel(Me, True, Nothing, LKDLInvoice)
         Await DLInvoiceVM.InitialiseDataloadAsync()
@@ -295,7 +295,7 @@ Public Class DLInvoiceViewModelCollection
       If serverReply.Success = False Then Return serverReply.ToServerReplyContext
 
       For Each LookupItem In serverReply.ModelList
-        If ClearList = False AndAlso (Me.VmList.Any(Function(x As DLInvoiceViewModel) x.ItemModel.ID = LookupItem.ID)) = True Then Continue For
+        If ClearList = False AndAlso (Me.VmList.Any(Function(x As DLInvoiceViewModel) x.ItemModel.TransID = LookupItem.ID)) = True Then Continue For
         Dim LKDLInvoice = New LKDLInvoiceViewModel With {.LKDLInvoiceModel = LookupItem}
         Dim DLInvoiceVM = New DLInvoiceViewModel(Me, True, Nothing, LKDLInvoice)
         Await DLInvoiceVM.InitialiseDataloadAsync()
@@ -581,7 +581,7 @@ Public Class DLInvoiceViewModelCollection
     For Each item In ItemList
       ' The lambda casts each VmList item to DLInvoiceViewModel, so every item in the list must be
       ' of that type.
-      Dim vm As DLInvoiceViewModel = Me.VmList.Where(Function(i As DLInvoiceViewModel) i.ItemModel.ID = item.ID).FirstOrDefault
+      Dim vm As DLInvoiceViewModel = Me.VmList.Where(Function(i As DLInvoiceViewModel) i.ItemModel.TransID = item.TransID).FirstOrDefault
       If vm Is Nothing Then
         vm = New DLInvoiceViewModel(Me, True, item)
       Else

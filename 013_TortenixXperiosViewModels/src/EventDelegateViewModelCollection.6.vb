@@ -28,7 +28,7 @@ Partial Public Class EventDelegateViewModelCollection
         For Each ItemModel In ItemList
             'ViewModelID = ModelID?
             Dim vm As EventDelegateViewModel =
-                VmList.Where(Function(c) TryCast(c.GetVmModel, EventDelegateModel).ID = ItemModel.ID).FirstOrDefault
+                VmList.Where(Function(c) TryCast(c.GetVmModel, EventDelegateModel).EventDelegate = ItemModel.EventDelegate).FirstOrDefault
 
             If vm Is Nothing Then
                 vm = New EventDelegateViewModel(Me, True, ItemModel, Nothing, False)

@@ -323,7 +323,7 @@ Partial Public Class ExamSessionApplicantViewModel
   ''' </summary>
   Public Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
     If Me.HasValidItem = False Then
-      Return Await Me.ParentCollection.GetItemAsync(Me.ItemModel.ID)
+      Return Await Me.ParentCollection.GetItemAsync(Me.ItemModel.ExamSessionApplicant)
     Else
       Return New ServerReplyContext()
     End If
@@ -335,14 +335,14 @@ Partial Public Class ExamSessionApplicantViewModel
   ''' </summary>
   Public Overrides Async Function GetItemAsync(Optional ByVal IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
     Me.ItemModel.Reset()
-    Return Await Me.ParentCollection.GetItemAsync(Me.ItemModel.ID, IncludeDependantsMask)
+    Return Await Me.ParentCollection.GetItemAsync(Me.ItemModel.ExamSessionApplicant, IncludeDependantsMask)
   End Function
 
   ''' <summary>
   ''' Sets the ID, then uses the other overload, which resets ItemModel and fetches.
   ''' </summary>
   Public Overrides Async Function GetItemAsync(ByVal ID As System.Guid, Optional ByVal IncludeDependantsMask As Integer = 0) As System.Threading.Tasks.Task(Of Tortenix.Xperios.Core.ServerReplyContext)
-    Me.ItemModel.ID = ID
+    Me.ItemModel.ExamSessionApplicant = ID
     Return Await Me.GetItemAsync(IncludeDependantsMask)
   End Function
 

@@ -57,7 +57,7 @@ Partial Public Class ExamSessionApplicantViewModelCollection
     Public Async Function LoadDependantListAsync(ByVal ItemList As List(Of ExamSessionApplicantModel)) As Task
 
         For Each Item As ExamSessionApplicantModel In ItemList
-            Dim vm As ExamSessionApplicantViewModel = VmList.Where(Function(x As IPupilActivityViewModel) x.ID = Item.ID).FirstOrDefault()
+            Dim vm As ExamSessionApplicantViewModel = VmList.Where(Function(x As IPupilActivityViewModel) x.ID = Item.ExamSessionApplicant).FirstOrDefault()
             ' Models are matched by ID, so an applicant already in the list gets its model
             ' replaced in place instead of getting a second view model.
             If vm Is Nothing Then

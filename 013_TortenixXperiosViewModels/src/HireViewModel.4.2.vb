@@ -75,7 +75,7 @@ Partial Public Class HireViewModel
             If res.IsSuccess Then Me.ItemModel = HireProxyTL.ItemModel
 
             ' ItemID is taken from the model after the timeline step, which may have replaced it.
-            Me.ItemID = Me.ItemModel.ID
+            Me.ItemID = Me.ItemModel.HireID
 
             'Get the access rights of the current user for this item
             Me.UserAccessRight = HireProxy.UserAccessRight

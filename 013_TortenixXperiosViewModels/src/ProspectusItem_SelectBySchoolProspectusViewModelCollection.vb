@@ -54,7 +54,7 @@ Public Class ProspectusItem_SelectBySchoolProspectusViewModelCollection
 #Region " Load List Methods "
 
         Public Overloads Async Function GetItemsAsync(ByVal ProspectusSchoolPurchase As Guid, ByVal LanguageCode As String) As Task(Of Core.ServerModelListReplyContext(Of ProspectusItem_SelectBySchoolProspectusModel))
-            Dim ServerReply As Tortenix.Core.ServerModelListReplyContext(Of ProspectusItem_SelectBySchoolProspectusModel)
+            Dim ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of ProspectusItem_SelectBySchoolProspectusModel)
             ServerReply = Await New ProspectusItemProxy(Me.UseMaster, False).SelectBySchoolProspectusAsync(ProspectusSchoolPurchase, LanguageCode)
             ' The list is already refreshed when the reply is returned, so callers only need to
             ' check Success.
@@ -62,7 +62,7 @@ Public Class ProspectusItem_SelectBySchoolProspectusViewModelCollection
             Return ServerReply
         End Function
 
-        Private Async Function LoadListAsync(ByVal ServerReply As Tortenix.Core.ServerModelListReplyContext(Of ProspectusItem_SelectBySchoolProspectusModel)) As Task
+        Private Async Function LoadListAsync(ByVal ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of ProspectusItem_SelectBySchoolProspectusModel)) As Task
             ' On a failed reply the list is not cleared, so the items from the previous load stay
             ' in place.
             If ServerReply.Success Then

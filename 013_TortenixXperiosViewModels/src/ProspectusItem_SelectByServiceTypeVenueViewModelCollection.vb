@@ -45,7 +45,7 @@ Public Class ProspectusItem_SelectByServiceTypeVenueViewModelCollection
 
 #Region " GetItemsAsync "
 
-    Public Async Function GetItemsAsync(ByVal VenueID As Guid, ByVal ServiceType As Guid, ByVal LanguageCode As String) As System.Threading.Tasks.Task(Of Tortenix.Core.ServerModelListReplyContext(Of ProspectusItem_SelectByServiceTypeVenueModel))
+    Public Async Function GetItemsAsync(ByVal VenueID As Guid, ByVal ServiceType As Guid, ByVal LanguageCode As String) As System.Threading.Tasks.Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of ProspectusItem_SelectByServiceTypeVenueModel))
 
         Dim ServerReply = Await New Tortenix.Xperios.DataProxy.ProspectusItemProxy(Me.UseMaster, False).SelectByServiceTypeVenueAsync(VenueID, ServiceType, LanguageCode)
 
@@ -56,7 +56,7 @@ Public Class ProspectusItem_SelectByServiceTypeVenueViewModelCollection
     End Function
 #End Region
 
-    Private Async Function LoadListAsync(ByVal ServerReply As Tortenix.Core.ServerModelListReplyContext(Of ProspectusItem_SelectByServiceTypeVenueModel)) As System.Threading.Tasks.Task
+    Private Async Function LoadListAsync(ByVal ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of ProspectusItem_SelectByServiceTypeVenueModel)) As System.Threading.Tasks.Task
 
         If (ServerReply.Success) Then
 

@@ -50,7 +50,7 @@ Public Class ProspectusItem_SelectParticipatingSchoolsViewModelCollection
     Return ServerReply
   End Function
 
-  Private Async Function LoadListAsync(ByVal ServerReply As Tortenix.Core.ServerModelListReplyContext(Of Models.ProspectusItem_SelectParticipatingSchoolsModel)) As Task
+  Private Async Function LoadListAsync(ByVal ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Models.ProspectusItem_SelectParticipatingSchoolsModel)) As Task
     If ServerReply.Success Then
       ' The list is cleared only on a successful reply, so a failed search leaves the previous
       ' rows in place.

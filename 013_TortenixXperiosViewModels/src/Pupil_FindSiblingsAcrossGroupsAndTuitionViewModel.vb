@@ -64,7 +64,7 @@ Public Class Pupil_FindSiblingsAcrossGroupsAndTuitionViewModel
             Dim retstr As String = ""
 
             If UserGetLabelDsc("ContactID", retstr) = False Then
-                retstr = [Shared].ViewModels.XperiosLanguage.GetLanguageString("ContactID", "Contact ID")
+                retstr = XperiosLanguage.GetLanguageString("ContactID", "Contact ID")
             End If
 
             Return retstr
@@ -167,7 +167,7 @@ Public Class Pupil_FindSiblingsAcrossGroupsAndTuitionViewModel
             Dim retstr As String = ""
 
             If UserGetLabelDsc("DOB", retstr) = False Then
-                retstr = [Shared].ViewModels.XperiosLanguage.GetLanguageString("DOB", "DOB")
+                retstr = XperiosLanguage.GetLanguageString("DOB", "DOB")
             End If
 
             Return retstr
@@ -279,7 +279,7 @@ Public Class Pupil_FindSiblingsAcrossGroupsAndTuitionViewModel
             Dim retstr As String = ""
 
             If UserGetLabelDsc("FirstName", retstr) = False Then
-                retstr = [Shared].ViewModels.XperiosLanguage.GetLanguageString("FirstName", "First Name")
+                retstr = XperiosLanguage.GetLanguageString("FirstName", "First Name")
             End If
 
             Return retstr
@@ -361,7 +361,7 @@ Public Class Pupil_FindSiblingsAcrossGroupsAndTuitionViewModel
             Dim retstr As String = ""
 
             If UserGetLabelDsc("LastName", retstr) = False Then
-                retstr = [Shared].ViewModels.XperiosLanguage.GetLanguageString("LastName", "Last Name")
+                retstr = XperiosLanguage.GetLanguageString("LastName", "Last Name")
             End If
 
             Return retstr

@@ -75,9 +75,9 @@ Public Class Pupil_FindSiblingsAcrossGroupsAndTuitionViewModelCollection
     ''' The reply is returned so the caller can check Success. The list is replaced only when
     ''' the reply succeeded.
     ''' </summary>
-    Public Async Function GetItemsAsync(ByVal PupilID As System.Guid, ByVal Debtor As System.Guid, ByVal StartDate As System.DateTime) As Task(Of Tortenix.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.Pupil_FindSiblingsAcrossGroupsAndTuitionModel))
+    Public Async Function GetItemsAsync(ByVal PupilID As System.Guid, ByVal Debtor As System.Guid, ByVal StartDate As System.DateTime) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.Pupil_FindSiblingsAcrossGroupsAndTuitionModel))
 
-        Dim ServerReply As Tortenix.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.Pupil_FindSiblingsAcrossGroupsAndTuitionModel)
+        Dim ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.Pupil_FindSiblingsAcrossGroupsAndTuitionModel)
 
         'Get list
         ServerReply = Await New Tortenix.Xperios.DataProxy.PupilProxy(MyBase.UseMaster, False).FindSiblingsAcrossGroupsAndTuitionAsync(PupilID, Debtor, StartDate)

@@ -76,7 +76,7 @@ Public Class Pupil_SplitIntoDebtorViewModel
       Dim dsc As String = "" 'Try and get a user defined Label
       ' A user-defined label takes precedence. Otherwise the language string is used, with
       ' "Debtor" as its default.
-      If UserGetLabelDsc("Debtor", dsc) = False Then dsc = [Shared].ViewModels.XperiosLanguage.GetLanguageString("Debtor", "Debtor")
+      If UserGetLabelDsc("Debtor", dsc) = False Then dsc = XperiosLanguage.GetLanguageString("Debtor", "Debtor")
       Return dsc
     End Get
   End Property
@@ -191,7 +191,7 @@ Public Class Pupil_SplitIntoDebtorViewModel
   Public ReadOnly Property ErrorMessage_Label As String
     Get
       Dim dsc As String = "" 'Try and get a user defined Label
-      If UserGetLabelDsc("ErrorMessage", dsc) = False Then dsc = [Shared].ViewModels.XperiosLanguage.GetLanguageString("ErrorMessage", "Error Message")
+      If UserGetLabelDsc("ErrorMessage", dsc) = False Then dsc = XperiosLanguage.GetLanguageString("ErrorMessage", "Error Message")
       Return dsc
     End Get
   End Property
@@ -278,7 +278,7 @@ Public Class Pupil_SplitIntoDebtorViewModel
   Public ReadOnly Property ErrorNumber_Label As String
     Get
       Dim dsc As String = "" 'Try and get a user defined Label
-      If UserGetLabelDsc("ErrorNumber", dsc) = False Then dsc = [Shared].ViewModels.XperiosLanguage.GetLanguageString("ErrorNumber", "Error Number")
+      If UserGetLabelDsc("ErrorNumber", dsc) = False Then dsc = XperiosLanguage.GetLanguageString("ErrorNumber", "Error Number")
       Return dsc
     End Get
   End Property

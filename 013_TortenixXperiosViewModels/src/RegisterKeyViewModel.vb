@@ -35,11 +35,8 @@ Partial Public Class RegisterKeyViewModel
             ' the getter, so a lookup-only card cannot be edited.
             If ItemModel Is Nothing Then Return
             Dim OldValue As Boolean = ItemModel.AbsentReasonProvided
-            ' This is a single-line If, so the Else belongs to the inner If. When the value
-            ' really changed, a field with no change-tracking entry raises PropertyChanged
-            ' itself, and a tracked field copies the tracker's Modified flag instead. When
-            ' nothing changed, neither happens.
-            If ChangePropertyValue(ItemModel.AbsentReasonProvided, value, "AbsentReasonProvided") = True Then If ItemModel.ChangeTracking Is Nothing OrElse ItemModel.ChangeTracking.itemmodification Is Nothing OrElse ItemModel.ChangeTracking.itemmodification.Item("AbsentReasonProvided") Is Nothing Then RaisePropertyChanged("AbsentReasonProvided") Else Modified = ItemModel.ChangeTracking.Modified
+            ' PropertyChanged is raised only when the value really changed.
+            If ChangePropertyValue(ItemModel.AbsentReasonProvided, value, "AbsentReasonProvided") = True Then RaisePropertyChanged("AbsentReasonProvided")
 
             ' This runs even when the value was unchanged, so the PropertyModified rules fire
             ' on every set, including a set to the same value.
@@ -99,7 +96,7 @@ Partial Public Class RegisterKeyViewModel
         Set(ByVal value As Boolean)
             If ItemModel Is Nothing Then Return
             Dim OldValue As Boolean = ItemModel.Chargeable
-            If ChangePropertyValue(ItemModel.Chargeable, value, "Chargeable") = True Then If ItemModel.ChangeTracking Is Nothing OrElse ItemModel.ChangeTracking.itemmodification Is Nothing OrElse ItemModel.ChangeTracking.itemmodification.Item("Chargeable") Is Nothing Then RaisePropertyChanged("Chargeable") Else Modified = ItemModel.ChangeTracking.Modified
+            If ChangePropertyValue(ItemModel.Chargeable, value, "Chargeable") = True Then RaisePropertyChanged("Chargeable")
 
             PropertyModified(Of Boolean)("Chargeable", OldValue)
         End Set
@@ -158,7 +155,7 @@ Partial Public Class RegisterKeyViewModel
             If value Is Nothing Then Return
             If ItemModel Is Nothing Then Return
             Dim OldValue As String = ItemModel.ColourHex
-            If ChangePropertyValue(ItemModel.ColourHex, value, "ColourHex") = True Then If ItemModel.ChangeTracking Is Nothing OrElse ItemModel.ChangeTracking.itemmodification Is Nothing OrElse ItemModel.ChangeTracking.itemmodification.Item("ColourHex") Is Nothing Then RaisePropertyChanged("ColourHex") Else Modified = ItemModel.ChangeTracking.Modified
+            If ChangePropertyValue(ItemModel.ColourHex, value, "ColourHex") = True Then RaisePropertyChanged("ColourHex")
 
             PropertyModified(Of String)("ColourHex", OldValue)
         End Set
@@ -222,7 +219,7 @@ Partial Public Class RegisterKeyViewModel
         Set(ByVal value As Boolean)
             If ItemModel Is Nothing Then Return
             Dim OldValue As Boolean = ItemModel.ParentCanSelect
-            If ChangePropertyValue(ItemModel.ParentCanSelect, value, "ParentCanSelect") = True Then If ItemModel.ChangeTracking Is Nothing OrElse ItemModel.ChangeTracking.itemmodification Is Nothing OrElse ItemModel.ChangeTracking.itemmodification.Item("ParentCanSelect") Is Nothing Then RaisePropertyChanged("ParentCanSelect") Else Modified = ItemModel.ChangeTracking.Modified
+            If ChangePropertyValue(ItemModel.ParentCanSelect, value, "ParentCanSelect") = True Then RaisePropertyChanged("ParentCanSelect")
 
             PropertyModified(Of Boolean)("ParentCanSelect", OldValue)
         End Set
@@ -275,7 +272,7 @@ Partial Public Class RegisterKeyViewModel
         Set(ByVal value As Boolean)
             If ItemModel Is Nothing Then Return
             Dim OldValue As Boolean = ItemModel.Present
-            If ChangePropertyValue(ItemModel.Present, value, "Present") = True Then If ItemModel.ChangeTracking Is Nothing OrElse ItemModel.ChangeTracking.itemmodification Is Nothing OrElse ItemModel.ChangeTracking.itemmodification.Item("Present") Is Nothing Then RaisePropertyChanged("Present") Else Modified = ItemModel.ChangeTracking.Modified
+            If ChangePropertyValue(ItemModel.Present, value, "Present") = True Then RaisePropertyChanged("Present")
 
             PropertyModified(Of Boolean)("Present", OldValue)
         End Set
@@ -331,7 +328,7 @@ Partial Public Class RegisterKeyViewModel
         Set(ByVal value As Guid)
             If ItemModel Is Nothing Then Return
             Dim OldValue As Guid = ItemModel.RegisterKey
-            If ChangePropertyValue(ItemModel.RegisterKey, value, "RegisterKey") = True Then If ItemModel.ChangeTracking Is Nothing OrElse ItemModel.ChangeTracking.itemmodification Is Nothing OrElse ItemModel.ChangeTracking.itemmodification.Item("RegisterKey") Is Nothing Then RaisePropertyChanged("RegisterKey") Else Modified = ItemModel.ChangeTracking.Modified
+            If ChangePropertyValue(ItemModel.RegisterKey, value, "RegisterKey") = True Then RaisePropertyChanged("RegisterKey")
 
             PropertyModified(Of Guid)("RegisterKey", OldValue)
         End Set
@@ -385,7 +382,7 @@ Partial Public Class RegisterKeyViewModel
             If value Is Nothing Then Return
             If ItemModel Is Nothing Then Return
             Dim OldValue As String = ItemModel.RegisterKeyChar
-            If ChangePropertyValue(ItemModel.RegisterKeyChar, value, "RegisterKeyChar") = True Then If ItemModel.ChangeTracking Is Nothing OrElse ItemModel.ChangeTracking.itemmodification Is Nothing OrElse ItemModel.ChangeTracking.itemmodification.Item("RegisterKeyChar") Is Nothing Then RaisePropertyChanged("RegisterKeyChar") Else Modified = ItemModel.ChangeTracking.Modified
+            If ChangePropertyValue(ItemModel.RegisterKeyChar, value, "RegisterKeyChar") = True Then RaisePropertyChanged("RegisterKeyChar")
 
             PropertyModified(Of String)("RegisterKeyChar", OldValue)
         End Set
@@ -448,7 +445,7 @@ Partial Public Class RegisterKeyViewModel
             If value Is Nothing Then Return
             If ItemModel Is Nothing Then Return
             Dim OldValue As String = ItemModel.RegisterKeyDsc
-            If ChangePropertyValue(ItemModel.RegisterKeyDsc, value, "RegisterKeyDsc") = True Then If ItemModel.ChangeTracking Is Nothing OrElse ItemModel.ChangeTracking.itemmodification Is Nothing OrElse ItemModel.ChangeTracking.itemmodification.Item("RegisterKeyDsc") Is Nothing Then RaisePropertyChanged("RegisterKeyDsc") Else Modified = ItemModel.ChangeTracking.Modified
+            If ChangePropertyValue(ItemModel.RegisterKeyDsc, value, "RegisterKeyDsc") = True Then RaisePropertyChanged("RegisterKeyDsc")
 
             PropertyModified(Of String)("RegisterKeyDsc", OldValue)
         End Set

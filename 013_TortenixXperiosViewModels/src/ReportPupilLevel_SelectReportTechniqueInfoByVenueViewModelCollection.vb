@@ -61,13 +61,13 @@ Public Class ReportPupilLevel_SelectReportTechniqueInfoByVenueViewModelCollectio
     ''' The reply is returned as well as loaded, so callers can check Success and read the server's
     ''' result.
     ''' </summary>
-    Public Async Function GetItemsAsync(VenueID As Guid, ReportPeriod As Guid) As Task(Of Tortenix.Core.ServerModelListReplyContext(Of ReportPupilLevel_SelectReportTechniqueInfoByVenueModel))
-        Dim ServerReply As Tortenix.Core.ServerModelListReplyContext(Of ReportPupilLevel_SelectReportTechniqueInfoByVenueModel) = Await New ReportPupilLevelProxy(UseMaster, False).SelectReportTechniqueInfoByVenueAsync(VenueID, ReportPeriod)
+    Public Async Function GetItemsAsync(VenueID As Guid, ReportPeriod As Guid) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of ReportPupilLevel_SelectReportTechniqueInfoByVenueModel))
+        Dim ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of ReportPupilLevel_SelectReportTechniqueInfoByVenueModel) = Await New ReportPupilLevelProxy(UseMaster, False).SelectReportTechniqueInfoByVenueAsync(VenueID, ReportPeriod)
         Await LoadListAsync(ServerReply)
         Return ServerReply
     End Function
 
-    Private Async Function LoadListAsync(ServerReply As Tortenix.Core.ServerModelListReplyContext(Of ReportPupilLevel_SelectReportTechniqueInfoByVenueModel)) As Task
+    Private Async Function LoadListAsync(ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of ReportPupilLevel_SelectReportTechniqueInfoByVenueModel)) As Task
         If ServerReply.Success Then
             ' Clearing happens only on success, so a failed reply leaves the earlier items in
             ' place.

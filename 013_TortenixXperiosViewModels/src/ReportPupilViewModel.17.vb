@@ -383,7 +383,7 @@ Partial Public Class ReportPupilViewModel
                 ' the categories were chosen. For example, with SchoolTeacher and FETeacher both
                 ' set, the text is "SchoolTeacher And FE Teacher". Reordering the checks changes
                 ' the displayed text.
-                If (ReportTeacherID_EWCRegistrationCategory And eTeacherEWCRegistrationCategory.None)<>0 Then
+                If (ReportTeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.None)<>0 Then
                     ' The separator is added only after some text exists, so the result never
                     ' starts with " And ". When no flag matches, the result stays empty.
                     If strFormattedValue<>"" Then strFormattedValue+=" And "
@@ -392,55 +392,55 @@ Partial Public Class ReportPupilViewModel
                     ' display language.
                     strFormattedValue+="None"
                 End If
-                If (ReportTeacherID_EWCRegistrationCategory And eTeacherEWCRegistrationCategory.SchoolTeacher)<>0 Then
+                If (ReportTeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.SchoolTeacher)<>0 Then
                     If strFormattedValue<>"" Then strFormattedValue+=" And "
                     strFormattedValue+="SchoolTeacher"
                 End If
-                If (ReportTeacherID_EWCRegistrationCategory And eTeacherEWCRegistrationCategory.IndependentSpecialPost16InstitutionLearningSupportWorker)<>0 Then
+                If (ReportTeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.IndependentSpecialPost16InstitutionLearningSupportWorker)<>0 Then
                     If strFormattedValue<>"" Then strFormattedValue+=" And "
                     strFormattedValue+="Independent Special Post-16 Institution Learning Support Worker"
                 End If
-                If (ReportTeacherID_EWCRegistrationCategory And eTeacherEWCRegistrationCategory.YouthWorker)<>0 Then
+                If (ReportTeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.YouthWorker)<>0 Then
                     If strFormattedValue<>"" Then strFormattedValue+=" And "
                     strFormattedValue+="Youth Worker"
                 End If
-                If (ReportTeacherID_EWCRegistrationCategory And eTeacherEWCRegistrationCategory.PrincipalsAndSeniorLeadersInFE)<>0 Then
+                If (ReportTeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.PrincipalsAndSeniorLeadersInFE)<>0 Then
                     If strFormattedValue<>"" Then strFormattedValue+=" And "
                     strFormattedValue+="Principals and senior leaders in further education"
                 End If
-                If (ReportTeacherID_EWCRegistrationCategory And eTeacherEWCRegistrationCategory.IndependantSchoolTeacher)<>0 Then
+                If (ReportTeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.IndependantSchoolTeacher)<>0 Then
                     If strFormattedValue<>"" Then strFormattedValue+=" And "
                     strFormattedValue+="IndependantSchoolTeacher"
                 End If
-                If (ReportTeacherID_EWCRegistrationCategory And eTeacherEWCRegistrationCategory.FELearningSupportWorker)<>0 Then
+                If (ReportTeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.FELearningSupportWorker)<>0 Then
                     If strFormattedValue<>"" Then strFormattedValue+=" And "
                     strFormattedValue+="FE Learning Support Worker"
                 End If
-                If (ReportTeacherID_EWCRegistrationCategory And eTeacherEWCRegistrationCategory.SchoolLearningSupportWorker)<>0 Then
+                If (ReportTeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.SchoolLearningSupportWorker)<>0 Then
                     If strFormattedValue<>"" Then strFormattedValue+=" And "
                     strFormattedValue+="School Learning Support Worker"
                 End If
-                If (ReportTeacherID_EWCRegistrationCategory And eTeacherEWCRegistrationCategory.AdultLearningPractitioners)<>0 Then
+                If (ReportTeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.AdultLearningPractitioners)<>0 Then
                     If strFormattedValue<>"" Then strFormattedValue+=" And "
                     strFormattedValue+="Adult learning practitioners"
                 End If
-                If (ReportTeacherID_EWCRegistrationCategory And eTeacherEWCRegistrationCategory.IndependentSpecialPost16InstitutionTeacher)<>0 Then
+                If (ReportTeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.IndependentSpecialPost16InstitutionTeacher)<>0 Then
                     If strFormattedValue<>"" Then strFormattedValue+=" And "
                     strFormattedValue+="Independent Special Post-16 Institution Teacher"
                 End If
-                If (ReportTeacherID_EWCRegistrationCategory And eTeacherEWCRegistrationCategory.YouthSupportWorker)<>0 Then
+                If (ReportTeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.YouthSupportWorker)<>0 Then
                     If strFormattedValue<>"" Then strFormattedValue+=" And "
                     strFormattedValue+="Youth Support Worker"
                 End If
-                If (ReportTeacherID_EWCRegistrationCategory And eTeacherEWCRegistrationCategory.IndependentSchoolLearningSupportWorker)<>0 Then
+                If (ReportTeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.IndependentSchoolLearningSupportWorker)<>0 Then
                     If strFormattedValue<>"" Then strFormattedValue+=" And "
                     strFormattedValue+="Independent School Learning Support Worker"
                 End If
-                If (ReportTeacherID_EWCRegistrationCategory And eTeacherEWCRegistrationCategory.WorkBasedLearningPractitioner)<>0 Then
+                If (ReportTeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.WorkBasedLearningPractitioner)<>0 Then
                     If strFormattedValue<>"" Then strFormattedValue+=" And "
                     strFormattedValue+="Work Based Learning Practitioner"
                 End If
-                If (ReportTeacherID_EWCRegistrationCategory And eTeacherEWCRegistrationCategory.FETeacher)<>0 Then
+                If (ReportTeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.FETeacher)<>0 Then
                     If strFormattedValue<>"" Then strFormattedValue+=" And "
                     strFormattedValue+="FE Teacher"
                 End If
@@ -469,7 +469,7 @@ Partial Public Class ReportPupilViewModel
                         ' This compares the whole value with None rather than testing one flag.
                         ' Any combination other than None counts as a value worth showing on
                         ' screen.
-                        Case TortenixCoreEnums.ModifyEnum.ShowOnScreen : Return ReportTeacherID_EWCRegistrationCategory <> eTeacherEWCRegistrationCategory.None
+                        Case TortenixCoreEnums.ModifyEnum.ShowOnScreen : Return ReportTeacherID_EWCRegistrationCategory <> TeacherModel.EWCRegistrationCategoryEnum.None
                         Case Else : Return True
                     End Select
                 Case Else : Return False

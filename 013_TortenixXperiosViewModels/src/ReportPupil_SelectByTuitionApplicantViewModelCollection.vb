@@ -49,9 +49,9 @@ Public Class ReportPupil_SelectByTuitionApplicantViewModelCollection
     Public Overloads Async Function GetItemsAsync(
                     ByVal TuitionApplicant As System.Guid,
                     ByVal ReportPeriod As System.Guid
-                    ) As Task(Of Tortenix.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.ReportPupil_SelectByTuitionApplicantModel))
+                    ) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.ReportPupil_SelectByTuitionApplicantModel))
         Dim DP As Tortenix.Xperios.DataProxy.ReportPupilProxy = New Tortenix.Xperios.DataProxy.ReportPupilProxy(UseMaster, False)
-        Dim Result As Tortenix.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.ReportPupil_SelectByTuitionApplicantModel) = Await DP.SelectByTuitionApplicantAsync(TuitionApplicant, ReportPeriod)
+        Dim Result As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.ReportPupil_SelectByTuitionApplicantModel) = Await DP.SelectByTuitionApplicantAsync(TuitionApplicant, ReportPeriod)
         ' Awaited before returning, so the caller gets the reply only after the list reflects
         ' it and can check Success itself.
         Await LoadListAsync(Result)
@@ -59,7 +59,7 @@ Public Class ReportPupil_SelectByTuitionApplicantViewModelCollection
     End Function
 
     Private Overloads Async Function LoadListAsync(
-                    ByVal ServerReply As Tortenix.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.ReportPupil_SelectByTuitionApplicantModel)
+                    ByVal ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.ReportPupil_SelectByTuitionApplicantModel)
                     ) As Task
         ' ***********************************************
         ' COLLECTIONS OF VIEW MODELS SHOULD NORMALLY NOT BE UPDATEABLE

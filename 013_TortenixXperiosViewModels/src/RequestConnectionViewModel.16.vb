@@ -789,7 +789,7 @@ Partial Public Class RequestConnectionViewModel
         ' Every flag whose bits are set adds its name, so one value can yield several names. For
         ' example, a value carrying SchoolTeacher and FETeacher gives "SchoolTeacher And FE
         ' Teacher". When none of the tested flags is set the result stays "".
-        If (Me.TeacherID_EWCRegistrationCategory And EWCRegistrationCategoryEnum.None) <> 0 Then
+        If (Me.TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.None) <> 0 Then
           ' The separator is added only after a name has been written, so the text never starts
           ' or ends with " And ".
           If result <> "" Then
@@ -797,7 +797,7 @@ Partial Public Class RequestConnectionViewModel
           End If
           result = result & "None"
         End If
-        If (Me.TeacherID_EWCRegistrationCategory And EWCRegistrationCategoryEnum.SchoolTeacher) <> 0 Then
+        If (Me.TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.SchoolTeacher) <> 0 Then
           If result <> "" Then
             result = result & " And "
           End If
@@ -805,19 +805,19 @@ Partial Public Class RequestConnectionViewModel
         End If
         ' The display text here differs in spelling from the enum member name. Searching for the
         ' displayed text will not find this member.
-        If (Me.TeacherID_EWCRegistrationCategory And EWCRegistrationCategoryEnum.IndependantSpecialPost16InstitutionLearningSupportWorker) <> 0 Then
+        If (Me.TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.IndependantSpecialPost16InstitutionLearningSupportWorker) <> 0 Then
           If result <> "" Then
             result = result & " And "
           End If
           result = result & "Independent Special Post-16 Institution Learning Support Worker"
         End If
-        If (Me.TeacherID_EWCRegistrationCategory And EWCRegistrationCategoryEnum.YouthWorker) <> 0 Then
+        If (Me.TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.YouthWorker) <> 0 Then
           If result <> "" Then
             result = result & " And "
           End If
           result = result & "Youth Worker"
         End If
-        If (Me.TeacherID_EWCRegistrationCategory And EWCRegistrationCategoryEnum.PrincipalsAndSeniorLeadersInFurtherEducation) <> 0 Then
+        If (Me.TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.PrincipalsAndSeniorLeadersInFurtherEducation) <> 0 Then
           If result <> "" Then
             result = result & " And "
           End If
@@ -825,49 +825,49 @@ Partial Public Class RequestConnectionViewModel
         End If
         ' This name is written exactly as the enum member, without spaces, unlike most of the
         ' other categories.
-        If (Me.TeacherID_EWCRegistrationCategory And EWCRegistrationCategoryEnum.IndependantSchoolTeacher) <> 0 Then
+        If (Me.TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.IndependantSchoolTeacher) <> 0 Then
           If result <> "" Then
             result = result & " And "
           End If
           result = result & "IndependantSchoolTeacher"
         End If
-        If (Me.TeacherID_EWCRegistrationCategory And EWCRegistrationCategoryEnum.FELearningSupportWorker) <> 0 Then
+        If (Me.TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.FELearningSupportWorker) <> 0 Then
           If result <> "" Then
             result = result & " And "
           End If
           result = result & "FE Learning Support Worker"
         End If
-        If (Me.TeacherID_EWCRegistrationCategory And EWCRegistrationCategoryEnum.SchoolLearningSupportWorker) <> 0 Then
+        If (Me.TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.SchoolLearningSupportWorker) <> 0 Then
           If result <> "" Then
             result = result & " And "
           End If
           result = result & "School Learning Support Worker"
         End If
-        If (Me.TeacherID_EWCRegistrationCategory And EWCRegistrationCategoryEnum.AdultLearningPractitioners) <> 0 Then
+        If (Me.TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.AdultLearningPractitioners) <> 0 Then
           If result <> "" Then
             result = result & " And "
           End If
           result = result & "Adult learning practitioners"
         End If
-        If (Me.TeacherID_EWCRegistrationCategory And EWCRegistrationCategoryEnum.IndependentSpecialPost16InstitutionTeacher) <> 0 Then
+        If (Me.TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.IndependentSpecialPost16InstitutionTeacher) <> 0 Then
           If result <> "" Then
             result = result & " And "
           End If
           result = result & "Independent Special Post-16 Institution Teacher"
         End If
-        If (Me.TeacherID_EWCRegistrationCategory And EWCRegistrationCategoryEnum.YouthSupportWorker) <> 0 Then
+        If (Me.TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.YouthSupportWorker) <> 0 Then
           If result <> "" Then
             result = result & " And "
           End If
           result = result & "Youth Support Worker"
         End If
-        If (Me.TeacherID_EWCRegistrationCategory And EWCRegistrationCategoryEnum.IndependantSchoolLearningSupportWorker) <> 0 Then
+        If (Me.TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.IndependantSchoolLearningSupportWorker) <> 0 Then
           If result <> "" Then
             result = result & " And "
           End If
           result = result & "Independent School Learning Support Worker"
         End If
-        If (Me.TeacherID_EWCRegistrationCategory And EWCRegistrationCategoryEnum.WorkBasedLearningPractitioner) <> 0 Then
+        If (Me.TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.WorkBasedLearningPractitioner) <> 0 Then
           If result <> "" Then
             result = result & " And "
           End If
@@ -875,7 +875,7 @@ Partial Public Class RequestConnectionViewModel
         End If
         ' A new category added to the enum shows nothing here until a matching check is added.
         ' Its place among these checks sets where it appears in the joined text.
-        If (Me.TeacherID_EWCRegistrationCategory And EWCRegistrationCategoryEnum.FETeacher) <> 0 Then
+        If (Me.TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.FETeacher) <> 0 Then
           If result <> "" Then
             result = result & " And "
           End If

@@ -11,7 +11,7 @@ Partial Public Class RequestConnectionViewModelCollection
     ''' </summary>
     Public Async Function GetItemsByEthnicGroupAsync(EthnicGroup As Guid, Optional ClearList As Boolean = False) As Task(Of ServerModelListReplyContext(Of RequestConnectionModel))
 
-        Dim lst As Models.ServerModelListReplyContext(Of Models.RequestConnectionModel)
+        Dim lst As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Models.RequestConnectionModel)
         ' Each call builds a new proxy with this collection's UseMaster setting.
         lst = Await New DataProxy.RequestConnectionProxy(Me.UseMaster, False).GetRequestConnectionModelListByEthnicGroupAsync(EthnicGroup)
         ' ClearList is passed through unchanged.
@@ -26,7 +26,7 @@ Partial Public Class RequestConnectionViewModelCollection
      
     Public Async Function GetItemsByGenderAsync(Gender As Guid, Optional ClearList As Boolean = False) As Task(Of ServerModelListReplyContext(Of RequestConnectionModel))
 
-        Dim lst As Models.ServerModelListReplyContext(Of Models.RequestConnectionModel)
+        Dim lst As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Models.RequestConnectionModel)
         lst = Await New DataProxy.RequestConnectionProxy(Me.UseMaster, False).GetRequestConnectionModelListByGenderAsync(Gender)
         Await Me.LoadListAsync(lst, ClearList)
         If Not Me.IsDependancyViewModel Then Me.LookupsLoaded = Await Me.LoadLookupsAsync()
@@ -36,7 +36,7 @@ Partial Public Class RequestConnectionViewModelCollection
      
     Public Async Function GetItemsByPupilIDAsync(PupilID As Guid, Optional ClearList As Boolean = False) As Task(Of ServerModelListReplyContext(Of RequestConnectionModel))
 
-        Dim lst As Models.ServerModelListReplyContext(Of Models.RequestConnectionModel)
+        Dim lst As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Models.RequestConnectionModel)
         lst = Await New DataProxy.RequestConnectionProxy(Me.UseMaster, False).GetRequestConnectionModelListByPupilIDAsync(PupilID)
         Await Me.LoadListAsync(lst, ClearList)
         If Not Me.IsDependancyViewModel Then Me.LookupsLoaded = Await Me.LoadLookupsAsync()
@@ -46,7 +46,7 @@ Partial Public Class RequestConnectionViewModelCollection
      
     Public Async Function GetItemsByRelationshipTypeAsync(RelationshipType As Guid, Optional ClearList As Boolean = False) As Task(Of ServerModelListReplyContext(Of RequestConnectionModel))
 
-        Dim lst As Models.ServerModelListReplyContext(Of Models.RequestConnectionModel)
+        Dim lst As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Models.RequestConnectionModel)
         lst = Await New DataProxy.RequestConnectionProxy(Me.UseMaster, False).GetRequestConnectionModelListByRelationshipTypeAsync(RelationshipType)
         Await Me.LoadListAsync(lst, ClearList)
         If Not Me.IsDependancyViewModel Then Me.LookupsLoaded = Await Me.LoadLookupsAsync()

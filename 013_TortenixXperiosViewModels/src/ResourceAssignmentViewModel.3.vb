@@ -168,35 +168,35 @@ Partial Public Class ResourceAssignmentViewModel
                 ' The category is an Integer matched against the enum. The display text is the
                 ' enum member name itself and is not passed through XperiosLanguage.
                 Select Case ContactID_ContactCategory
-                    Case ContactCategoryEnum.None
+                    Case ContactModel.ContactCategoryEnum.None
                         Return "None"
-                    Case ContactCategoryEnum.User
+                    Case ContactModel.ContactCategoryEnum.User
                         Return "User"
-                    Case ContactCategoryEnum.XperiosTeacher
+                    Case ContactModel.ContactCategoryEnum.XperiosTeacher
                         Return "XperiosTeacher"
-                    Case ContactCategoryEnum.Prospect
+                    Case ContactModel.ContactCategoryEnum.Prospect
                         Return "Prospect"
-                    Case ContactCategoryEnum.Centre
+                    Case ContactModel.ContactCategoryEnum.Centre
                         Return "Centre"
-                    Case ContactCategoryEnum.Repairer
+                    Case ContactModel.ContactCategoryEnum.Repairer
                         Return "Repairer"
-                    Case ContactCategoryEnum.Debtor
+                    Case ContactModel.ContactCategoryEnum.Debtor
                         Return "Debtor"
-                    Case ContactCategoryEnum.ParentGuardian
+                    Case ContactModel.ContactCategoryEnum.ParentGuardian
                         Return "ParentGuardian"
-                    Case ContactCategoryEnum.Teacher
+                    Case ContactModel.ContactCategoryEnum.Teacher
                         Return "Teacher"
-                    Case ContactCategoryEnum.XperiosCustomer
+                    Case ContactModel.ContactCategoryEnum.XperiosCustomer
                         Return "XperiosCustomer"
-                    Case ContactCategoryEnum.Creditor
+                    Case ContactModel.ContactCategoryEnum.Creditor
                         Return "Creditor"
-                    Case ContactCategoryEnum.Pupil
+                    Case ContactModel.ContactCategoryEnum.Pupil
                         Return "Pupil"
-                    Case ContactCategoryEnum.Booker
+                    Case ContactModel.ContactCategoryEnum.Booker
                         Return "Booker"
-                    Case ContactCategoryEnum.School
+                    Case ContactModel.ContactCategoryEnum.School
                         Return "School"
-                    Case ContactCategoryEnum.XperiosUser
+                    Case ContactModel.ContactCategoryEnum.XperiosUser
                         Return "XperiosUser"
                 End Select
                 ' Any integer that matches no listed member shows as an empty string, not as the
@@ -229,7 +229,7 @@ Partial Public Class ResourceAssignmentViewModel
                         Case Tortenix.Xperios.Core.TortenixCoreEnums.ViewEnum.Details
                             ' A category equal to None hides the field on the details view. Every
                             ' other listed member shows it.
-                            If ContactID_ContactCategory = ContactCategoryEnum.None Then
+                            If ContactID_ContactCategory = ContactModel.ContactCategoryEnum.None Then
                                 Return False
                             End If
                             Return True

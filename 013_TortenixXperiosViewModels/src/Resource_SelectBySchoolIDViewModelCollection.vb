@@ -60,9 +60,9 @@ Public Class Resource_SelectBySchoolIDViewModelCollection
 	End Function
 
 	'Load the collection with dataload parameters 
-       Public Async Function GetItemsAsync(ByVal SchoolID As System.Guid) As Task(Of Tortenix.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.Resource_SelectBySchoolIDModel))
+       Public Async Function GetItemsAsync(ByVal SchoolID As System.Guid) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.Resource_SelectBySchoolIDModel))
 		
-		Dim ServerReply As Tortenix.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.Resource_SelectBySchoolIDModel) 
+		Dim ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.Resource_SelectBySchoolIDModel) 
 		ServerReply = Await (New Tortenix.Xperios.DataProxy.ResourceProxy(Me.UseMaster, False)).SelectBySchoolIDAsync(SchoolID)
 		
 		Await LoadListAsync(ServerReply)
@@ -74,7 +74,7 @@ Public Class Resource_SelectBySchoolIDViewModelCollection
 
 
 	'Load the collection from the server collection context
-       Private Async Function LoadListAsync(ByVal ServerReply As Tortenix.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.Resource_SelectBySchoolIDModel)) As Task
+       Private Async Function LoadListAsync(ByVal ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.Resource_SelectBySchoolIDModel)) As Task
 		
 		'Evaluate result context
 		If ServerReply.Success = True Then

@@ -248,7 +248,7 @@ Partial Public Class SLAHistoryViewModel
 		Get
 			' In the designer there is no loaded hire, so fixed sample text is returned to
 			' give the editor something to display.
-			If Me.Bootstrapper.IsDesignMode = True Then Return "(Tags Value)"
+			If Bootstrapper.IsDesignMode = True Then Return "(Tags Value)"
 			' The ?. operator yields Nothing when no hire is linked, so callers must handle a
 			' Nothing tags value.
 			Return HireID_HireLK?.Tags
@@ -287,7 +287,7 @@ Partial Public Class SLAHistoryViewModel
 		Get
 			' The designer gets a fixed Guid instead of Nothing, so HasValue-based visibility
 			' treats the field as filled while designing.
-			If Me.Bootstrapper.IsDesignMode = True Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
+			If Bootstrapper.IsDesignMode = True Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
 			' Nothing when no hire is linked or the hire has no pupil.
 			Return HireID_HireLK?.PupilID
 		End Get
@@ -325,7 +325,7 @@ Partial Public Class SLAHistoryViewModel
 	Public ReadOnly Property HireID_LinkedHire As Boolean
 		Get
 			' In the designer a fixed False is returned, so the hire lookup is never read.
-			If Me.Bootstrapper.IsDesignMode = True Then Return False
+			If Bootstrapper.IsDesignMode = True Then Return False
 			Return HireID_HireLK?.LinkedHire
 		End Get
 	End Property
@@ -364,7 +364,7 @@ Partial Public Class SLAHistoryViewModel
 	<VSEditor("tblHire", "ResourcesAssigned")>
 	Public ReadOnly Property HireID_ResourcesAssigned As Boolean
 		Get
-			If Me.Bootstrapper.IsDesignMode = True Then Return False
+			If Bootstrapper.IsDesignMode = True Then Return False
 			Return HireID_HireLK?.ResourcesAssigned
 		End Get
 	End Property
@@ -399,7 +399,7 @@ Partial Public Class SLAHistoryViewModel
 	<VSEditor("tblHire", "AcademicYear")>
 	Public ReadOnly Property HireID_AcademicYear As System.Guid?
 		Get
-			If Me.Bootstrapper.IsDesignMode = True Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
+			If Bootstrapper.IsDesignMode = True Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
 			' Nothing when no hire is linked or the hire has no academic year set.
 			Return HireID_HireLK?.AcademicYear
 		End Get
@@ -439,7 +439,7 @@ Partial Public Class SLAHistoryViewModel
 	<VSEditor("tblHire", "Term1InvoiceLineID")>
 	Public ReadOnly Property HireID_Term1InvoiceLineID As System.Guid?
 		Get
-			If Me.Bootstrapper.IsDesignMode = True Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
+			If Bootstrapper.IsDesignMode = True Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
 			Return HireID_HireLK?.Term1InvoiceLineID
 		End Get
 	End Property
@@ -475,7 +475,7 @@ Partial Public Class SLAHistoryViewModel
 	<VSEditor("tblHire", "Term2InvoiceLineID")>
 	Public ReadOnly Property HireID_Term2InvoiceLineID As System.Guid?
 		Get
-			If Me.Bootstrapper.IsDesignMode = True Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
+			If Bootstrapper.IsDesignMode = True Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
 			Return HireID_HireLK?.Term2InvoiceLineID
 		End Get
 	End Property
@@ -508,7 +508,7 @@ Partial Public Class SLAHistoryViewModel
 	<VSEditor("tblHire", "Term3InvoiceLineID")>
 	Public ReadOnly Property HireID_Term3InvoiceLineID As System.Guid?
 		Get
-			If Me.Bootstrapper.IsDesignMode = True Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
+			If Bootstrapper.IsDesignMode = True Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
 			Return HireID_HireLK?.Term3InvoiceLineID
 		End Get
 	End Property
@@ -541,7 +541,7 @@ Partial Public Class SLAHistoryViewModel
 	<VSEditor("tblHire", "Term4InvoiceLineID")>
 	Public ReadOnly Property HireID_Term4InvoiceLineID As System.Guid?
 		Get
-			If Me.Bootstrapper.IsDesignMode = True Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
+			If Bootstrapper.IsDesignMode = True Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
 			Return HireID_HireLK?.Term4InvoiceLineID
 		End Get
 	End Property
@@ -574,7 +574,7 @@ Partial Public Class SLAHistoryViewModel
 	<VSEditor("tblHire", "Term5InvoiceLineID")>
 	Public ReadOnly Property HireID_Term5InvoiceLineID As System.Guid?
 		Get
-			If Me.Bootstrapper.IsDesignMode = True Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
+			If Bootstrapper.IsDesignMode = True Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
 			Return HireID_HireLK?.Term5InvoiceLineID
 		End Get
 	End Property
@@ -607,7 +607,7 @@ Partial Public Class SLAHistoryViewModel
 	<VSEditor("tblHire", "Term6InvoiceLineID")>
 	Public ReadOnly Property HireID_Term6InvoiceLineID As System.Guid?
 		Get
-			If Me.Bootstrapper.IsDesignMode = True Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
+			If Bootstrapper.IsDesignMode = True Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
 			Return HireID_HireLK?.Term6InvoiceLineID
 		End Get
 	End Property
@@ -642,7 +642,7 @@ Partial Public Class SLAHistoryViewModel
 		Get
 			' In the designer a fixed False is returned, so the delivery flag shows as
 			' unticked.
-			If Me.Bootstrapper.IsDesignMode = True Then Return False
+			If Bootstrapper.IsDesignMode = True Then Return False
 			Return HireID_HireLK?.DeliveryOffered
 		End Get
 	End Property
@@ -677,7 +677,7 @@ Partial Public Class SLAHistoryViewModel
 	<VSEditor("tblHire", "DeliveryRequired")>
 	Public ReadOnly Property HireID_DeliveryRequired As Boolean
 		Get
-			If Me.Bootstrapper.IsDesignMode = True Then Return False
+			If Bootstrapper.IsDesignMode = True Then Return False
 			Return HireID_HireLK?.DeliveryRequired
 		End Get
 	End Property
@@ -714,7 +714,7 @@ Partial Public Class SLAHistoryViewModel
 		Get
 			' In the designer a fixed False is returned, so the deposit flag shows as
 			' unticked.
-			If Me.Bootstrapper.IsDesignMode = True Then Return False
+			If Bootstrapper.IsDesignMode = True Then Return False
 			Return HireID_HireLK?.DepositRequired
 		End Get
 	End Property
@@ -755,7 +755,7 @@ Partial Public Class SLAHistoryViewModel
 		Get
 			' As with the other Guid fields, the designer gets a fixed placeholder Guid and no
 			' hire is read.
-			If Me.Bootstrapper.IsDesignMode = True Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
+			If Bootstrapper.IsDesignMode = True Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
 			Return HireID_HireLK?.VATCode
 		End Get
 	End Property

@@ -599,7 +599,7 @@ Public Class SchoolActivityWB
                 If Not ParentItem Is Nothing Then
                     Me.ParentID = ParentItem.ParentID
                 Else
-                    Dim ParentLKListCtx As ServerObjectListReplyContext(Of Guid) = Await New ContactProxy().SelectLookupMatchingIndividualAsync(Me.ParentTitle, Me.ParentFirstName, Me.ParentLastName, ContactCategoryEnum.Parent, Me.AddressLine1, Me.PrivateEmail,
+                    Dim ParentLKListCtx As ServerObjectListReplyContext(Of Guid) = Await New ContactProxy().SelectLookupMatchingIndividualAsync(Me.ParentTitle, Me.ParentFirstName, Me.ParentLastName, ContactModel.ContactCategoryEnum.Parent, Me.AddressLine1, Me.PrivateEmail,
                                                                                                                            Me.LandLine, Me.Mobile)
                     If Not ParentLKListCtx.Success Then
                         ErrorAction(XperiosLanguage.GetLanguageString("CrossRefFailed_Label", "Cross Ref failed") & " " & ParentLKListCtx.ErrorContext.Message)

@@ -102,7 +102,7 @@ Public Class School_UpdateLastSLANotificationViewModel
             ' A user-defined caption takes precedence over the language string, whose default is
             ' "Lines Updated".
             If UserGetLabelDsc("LinesUpdated", FieldCaption) Then Return FieldCaption
-            Return [Shared].ViewModels.XperiosLanguage.GetLanguageString("LinesUpdated", "Lines Updated")
+            Return XperiosLanguage.GetLanguageString("LinesUpdated", "Lines Updated")
         End Get
     End Property
 

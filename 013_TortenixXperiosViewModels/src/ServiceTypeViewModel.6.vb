@@ -13,7 +13,7 @@ Partial Public Class ServiceTypeViewModel
     ''' attribute names the tblServiceType column. Renaming an option means changing those string
     ''' keys as well as the NameOf references.
     ''' </summary>
-    <VSEditor(NameOf(tblServiceType), NameOf(tblServiceType.RequestAdditionalContactsIfAdult))>
+    <VSEditor("tblServiceType", "RequestAdditionalContactsIfAdult")>
     Public Property RequestAdditionalContactsIfAdult As Boolean
         Get
             ' In design mode no model is read. Nothing converts to False here, so the designer
@@ -39,13 +39,13 @@ Partial Public Class ServiceTypeViewModel
                 Dim oldValue As Boolean = Me.ItemModel.RequestAdditionalContactsIfAdult
                 ' PropertyChanged for this property is raised only when ChangePropertyValue
                 ' returns True, so setting the same value again triggers no binding refresh.
-                If ChangePropertyValue(Me.ItemModel.RequestAdditionalContactsIfAdult, value, NameOf(tblServiceType.RequestAdditionalContactsIfAdult)) Then
+                If ChangePropertyValue(Me.ItemModel.RequestAdditionalContactsIfAdult, value, "RequestAdditionalContactsIfAdult") Then
                     RaisePropertyChanged(NameOf(RequestAdditionalContactsIfAdult))
 
                 End If
                 ' This runs whether or not ChangePropertyValue reported a change, with the value
                 ' read before the set.
-                Me.PropertyModified(Of Boolean)(NameOf(tblServiceType.RequestAdditionalContactsIfAdult), oldValue, True)
+                Me.PropertyModified(Of Boolean)("RequestAdditionalContactsIfAdult", oldValue, True)
             End If
         End Set
     End Property
@@ -110,7 +110,7 @@ Partial Public Class ServiceTypeViewModel
     ''' This is the only text option here. Its getter can return Nothing, and its setter ignores
     ''' Nothing, unlike the Boolean options.
     ''' </summary>
-    <VSEditor(NameOf(tblServiceType), NameOf(tblServiceType.RequestChangeInfoText), MaxLength:=4000)>
+    <VSEditor("tblServiceType", "RequestChangeInfoText", MaxLength:=4000)>
     Public Property RequestChangeInfoText As String
         Get
             ' Design mode shows placeholder text instead of reading a model, so the designer can
@@ -132,13 +132,13 @@ Partial Public Class ServiceTypeViewModel
             ' it to "" instead.
             If (Me.ItemModel IsNot Nothing) AndAlso (value IsNot Nothing) Then
                 Dim oldValue As String = Me.ItemModel.RequestChangeInfoText
-                If ChangePropertyValue(Me.ItemModel.RequestChangeInfoText, value, NameOf(tblServiceType.RequestChangeInfoText)) Then
+                If ChangePropertyValue(Me.ItemModel.RequestChangeInfoText, value, "RequestChangeInfoText") Then
                     RaisePropertyChanged(NameOf(RequestChangeInfoText))
 
                 End If
                 ' As with the Boolean options, this runs even when the text was unchanged, and
                 ' receives the text from before the set.
-                Me.PropertyModified(Of String)(NameOf(tblServiceType.RequestChangeInfoText), oldValue, True)
+                Me.PropertyModified(Of String)("RequestChangeInfoText", oldValue, True)
             End If
         End Set
     End Property
@@ -202,7 +202,7 @@ Partial Public Class ServiceTypeViewModel
         End Get
     End Property
 
-    <VSEditor(NameOf(tblServiceType), NameOf(tblServiceType.RequestDOBIfAdult))>
+    <VSEditor("tblServiceType", "RequestDOBIfAdult")>
     Public Property RequestDOBIfAdult As Boolean
         Get
             If Bootstrapper.IsDesignMode Then
@@ -218,11 +218,11 @@ Partial Public Class ServiceTypeViewModel
         Set(ByVal value As Boolean)
             If (Me.ItemModel IsNot Nothing) Then
                 Dim oldValue As Boolean = Me.ItemModel.RequestDOBIfAdult
-                If ChangePropertyValue(Me.ItemModel.RequestDOBIfAdult, value, NameOf(tblServiceType.RequestDOBIfAdult)) Then
+                If ChangePropertyValue(Me.ItemModel.RequestDOBIfAdult, value, "RequestDOBIfAdult") Then
                     RaisePropertyChanged(NameOf(RequestDOBIfAdult))
 
                 End If
-                Me.PropertyModified(Of Boolean)(NameOf(tblServiceType.RequestDOBIfAdult), oldValue, True)
+                Me.PropertyModified(Of Boolean)("RequestDOBIfAdult", oldValue, True)
             End If
         End Set
     End Property
@@ -275,7 +275,7 @@ Partial Public Class ServiceTypeViewModel
         End Get
     End Property
 
-    <VSEditor(NameOf(tblServiceType), NameOf(tblServiceType.Requires2ndContact))>
+    <VSEditor("tblServiceType", "Requires2ndContact")>
     Public Property Requires2ndContact As Boolean
         Get
             If Bootstrapper.IsDesignMode Then
@@ -291,11 +291,11 @@ Partial Public Class ServiceTypeViewModel
         Set(ByVal value As Boolean)
             If (Me.ItemModel IsNot Nothing) Then
                 Dim oldValue As Boolean = Me.ItemModel.Requires2ndContact
-                If ChangePropertyValue(Me.ItemModel.Requires2ndContact, value, NameOf(tblServiceType.Requires2ndContact)) Then
+                If ChangePropertyValue(Me.ItemModel.Requires2ndContact, value, "Requires2ndContact") Then
                     RaisePropertyChanged(NameOf(Requires2ndContact))
 
                 End If
-                Me.PropertyModified(Of Boolean)(NameOf(tblServiceType.Requires2ndContact), oldValue, True)
+                Me.PropertyModified(Of Boolean)("Requires2ndContact", oldValue, True)
             End If
         End Set
     End Property
@@ -348,7 +348,7 @@ Partial Public Class ServiceTypeViewModel
         End Get
     End Property
 
-    <VSEditor(NameOf(tblServiceType), NameOf(tblServiceType.RequiresDoctorDetails))>
+    <VSEditor("tblServiceType", "RequiresDoctorDetails")>
     Public Property RequiresDoctorDetails As Boolean
         Get
             If Bootstrapper.IsDesignMode Then
@@ -364,11 +364,11 @@ Partial Public Class ServiceTypeViewModel
         Set(ByVal value As Boolean)
             If (Me.ItemModel IsNot Nothing) Then
                 Dim oldValue As Boolean = Me.ItemModel.RequiresDoctorDetails
-                If ChangePropertyValue(Me.ItemModel.RequiresDoctorDetails, value, NameOf(tblServiceType.RequiresDoctorDetails)) Then
+                If ChangePropertyValue(Me.ItemModel.RequiresDoctorDetails, value, "RequiresDoctorDetails") Then
                     RaisePropertyChanged(NameOf(RequiresDoctorDetails))
 
                 End If
-                Me.PropertyModified(Of Boolean)(NameOf(tblServiceType.RequiresDoctorDetails), oldValue, True)
+                Me.PropertyModified(Of Boolean)("RequiresDoctorDetails", oldValue, True)
             End If
         End Set
     End Property
@@ -426,7 +426,7 @@ Partial Public Class ServiceTypeViewModel
     ''' ResourceServiceType_IsChecked mirrors HasValue, and its setter is the usual way this value
     ''' gets set or cleared.
     ''' </summary>
-    <VSEditor(NameOf(tblServiceType), NameOf(tblServiceType.ResourceServiceType))>
+    <VSEditor("tblServiceType", "ResourceServiceType")>
     Public Property ResourceServiceType As Guid?
         Get
             If Bootstrapper.IsDesignMode Then
@@ -450,7 +450,7 @@ Partial Public Class ServiceTypeViewModel
                 Dim oldValue As Guid? = Me.ItemModel.ResourceServiceType
                 ' Same change rule as the other options: the extra notifications below are raised
                 ' only when the value actually changed.
-                If ChangePropertyValue(Me.ItemModel.ResourceServiceType, value, NameOf(tblServiceType.ResourceServiceType)) Then
+                If ChangePropertyValue(Me.ItemModel.ResourceServiceType, value, "ResourceServiceType") Then
                     RaisePropertyChanged(NameOf(ResourceServiceType))
                     ' In Construct mode, visibility depends on ResourceServiceType.HasValue, so it
                     ' is raised again whenever the value actually changes.
@@ -463,7 +463,7 @@ Partial Public Class ServiceTypeViewModel
                 End If
                 ' Receives the Guid from before the set, including Nothing when no service type
                 ' was linked.
-                Me.PropertyModified(Of Guid?)(NameOf(tblServiceType.ResourceServiceType), oldValue, True)
+                Me.PropertyModified(Of Guid?)("ResourceServiceType", oldValue, True)
             End If
         End Set
     End Property
@@ -574,7 +574,7 @@ Partial Public Class ServiceTypeViewModel
         End Get
     End Property
 
-    <VSEditor(NameOf(tblServiceType), NameOf(tblServiceType.SendCancelEmail))>
+    <VSEditor("tblServiceType", "SendCancelEmail")>
     Public Property SendCancelEmail As Boolean
         Get
             If Bootstrapper.IsDesignMode Then
@@ -590,11 +590,11 @@ Partial Public Class ServiceTypeViewModel
         Set(ByVal value As Boolean)
             If (Me.ItemModel IsNot Nothing) Then
                 Dim oldValue As Boolean = Me.ItemModel.SendCancelEmail
-                If ChangePropertyValue(Me.ItemModel.SendCancelEmail, value, NameOf(tblServiceType.SendCancelEmail)) Then
+                If ChangePropertyValue(Me.ItemModel.SendCancelEmail, value, "SendCancelEmail") Then
                     RaisePropertyChanged(NameOf(SendCancelEmail))
 
                 End If
-                Me.PropertyModified(Of Boolean)(NameOf(tblServiceType.SendCancelEmail), oldValue, True)
+                Me.PropertyModified(Of Boolean)("SendCancelEmail", oldValue, True)
             End If
         End Set
     End Property
@@ -647,7 +647,7 @@ Partial Public Class ServiceTypeViewModel
         End Get
     End Property
 
-    <VSEditor(NameOf(tblServiceType), NameOf(tblServiceType.SendNewApplicationEmail))>
+    <VSEditor("tblServiceType", "SendNewApplicationEmail")>
     Public Property SendNewApplicationEmail As Boolean
         Get
             If Bootstrapper.IsDesignMode Then
@@ -663,11 +663,11 @@ Partial Public Class ServiceTypeViewModel
         Set(ByVal value As Boolean)
             If (Me.ItemModel IsNot Nothing) Then
                 Dim oldValue As Boolean = Me.ItemModel.SendNewApplicationEmail
-                If ChangePropertyValue(Me.ItemModel.SendNewApplicationEmail, value, NameOf(tblServiceType.SendNewApplicationEmail)) Then
+                If ChangePropertyValue(Me.ItemModel.SendNewApplicationEmail, value, "SendNewApplicationEmail") Then
                     RaisePropertyChanged(NameOf(SendNewApplicationEmail))
 
                 End If
-                Me.PropertyModified(Of Boolean)(NameOf(tblServiceType.SendNewApplicationEmail), oldValue, True)
+                Me.PropertyModified(Of Boolean)("SendNewApplicationEmail", oldValue, True)
             End If
         End Set
     End Property
@@ -720,7 +720,7 @@ Partial Public Class ServiceTypeViewModel
         End Get
     End Property
 
-    <VSEditor(NameOf(tblServiceType), NameOf(tblServiceType.SendNewApplicationToTeacherEmail))>
+    <VSEditor("tblServiceType", "SendNewApplicationToTeacherEmail")>
     Public Property SendNewApplicationToTeacherEmail As Boolean
         Get
             If Bootstrapper.IsDesignMode Then
@@ -736,11 +736,11 @@ Partial Public Class ServiceTypeViewModel
         Set(ByVal value As Boolean)
             If (Me.ItemModel IsNot Nothing) Then
                 Dim oldValue As Boolean = Me.ItemModel.SendNewApplicationToTeacherEmail
-                If ChangePropertyValue(Me.ItemModel.SendNewApplicationToTeacherEmail, value, NameOf(tblServiceType.SendNewApplicationToTeacherEmail)) Then
+                If ChangePropertyValue(Me.ItemModel.SendNewApplicationToTeacherEmail, value, "SendNewApplicationToTeacherEmail") Then
                     RaisePropertyChanged(NameOf(SendNewApplicationToTeacherEmail))
 
                 End If
-                Me.PropertyModified(Of Boolean)(NameOf(tblServiceType.SendNewApplicationToTeacherEmail), oldValue, True)
+                Me.PropertyModified(Of Boolean)("SendNewApplicationToTeacherEmail", oldValue, True)
             End If
         End Set
     End Property
@@ -793,7 +793,7 @@ Partial Public Class ServiceTypeViewModel
         End Get
     End Property
 
-    <VSEditor(NameOf(tblServiceType), NameOf(tblServiceType.SendNextLessonEmail))>
+    <VSEditor("tblServiceType", "SendNextLessonEmail")>
     Public Property SendNextLessonEmail As Boolean
         Get
             If Bootstrapper.IsDesignMode Then
@@ -809,11 +809,11 @@ Partial Public Class ServiceTypeViewModel
         Set(ByVal value As Boolean)
             If (Me.ItemModel IsNot Nothing) Then
                 Dim oldValue As Boolean = Me.ItemModel.SendNextLessonEmail
-                If ChangePropertyValue(Me.ItemModel.SendNextLessonEmail, value, NameOf(tblServiceType.SendNextLessonEmail)) Then
+                If ChangePropertyValue(Me.ItemModel.SendNextLessonEmail, value, "SendNextLessonEmail") Then
                     RaisePropertyChanged(NameOf(SendNextLessonEmail))
 
                 End If
-                Me.PropertyModified(Of Boolean)(NameOf(tblServiceType.SendNextLessonEmail), oldValue, True)
+                Me.PropertyModified(Of Boolean)("SendNextLessonEmail", oldValue, True)
             End If
         End Set
     End Property
@@ -866,7 +866,7 @@ Partial Public Class ServiceTypeViewModel
         End Get
     End Property
 
-    <VSEditor(NameOf(tblServiceType), NameOf(tblServiceType.SendResourceAssignedEmail))>
+    <VSEditor("tblServiceType", "SendResourceAssignedEmail")>
     Public Property SendResourceAssignedEmail As Boolean
         Get
             If Bootstrapper.IsDesignMode Then
@@ -882,11 +882,11 @@ Partial Public Class ServiceTypeViewModel
         Set(ByVal value As Boolean)
             If (Me.ItemModel IsNot Nothing) Then
                 Dim oldValue As Boolean = Me.ItemModel.SendResourceAssignedEmail
-                If ChangePropertyValue(Me.ItemModel.SendResourceAssignedEmail, value, NameOf(tblServiceType.SendResourceAssignedEmail)) Then
+                If ChangePropertyValue(Me.ItemModel.SendResourceAssignedEmail, value, "SendResourceAssignedEmail") Then
                     RaisePropertyChanged(NameOf(SendResourceAssignedEmail))
 
                 End If
-                Me.PropertyModified(Of Boolean)(NameOf(tblServiceType.SendResourceAssignedEmail), oldValue, True)
+                Me.PropertyModified(Of Boolean)("SendResourceAssignedEmail", oldValue, True)
             End If
         End Set
     End Property
@@ -939,7 +939,7 @@ Partial Public Class ServiceTypeViewModel
         End Get
     End Property
 
-    <VSEditor(NameOf(tblServiceType), NameOf(tblServiceType.SendScheduleChangeEmail))>
+    <VSEditor("tblServiceType", "SendScheduleChangeEmail")>
     Public Property SendScheduleChangeEmail As Boolean
         Get
             If Bootstrapper.IsDesignMode Then
@@ -955,11 +955,11 @@ Partial Public Class ServiceTypeViewModel
         Set(ByVal value As Boolean)
             If (Me.ItemModel IsNot Nothing) Then
                 Dim oldValue As Boolean = Me.ItemModel.SendScheduleChangeEmail
-                If ChangePropertyValue(Me.ItemModel.SendScheduleChangeEmail, value, NameOf(tblServiceType.SendScheduleChangeEmail)) Then
+                If ChangePropertyValue(Me.ItemModel.SendScheduleChangeEmail, value, "SendScheduleChangeEmail") Then
                     RaisePropertyChanged(NameOf(SendScheduleChangeEmail))
 
                 End If
-                Me.PropertyModified(Of Boolean)(NameOf(tblServiceType.SendScheduleChangeEmail), oldValue, True)
+                Me.PropertyModified(Of Boolean)("SendScheduleChangeEmail", oldValue, True)
             End If
         End Set
     End Property

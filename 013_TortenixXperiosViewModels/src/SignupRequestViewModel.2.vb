@@ -981,37 +981,37 @@ Partial Public Class SignupRequestViewModel
             ' Each listed enum member maps to its own display text. The order of the cases does
             ' not matter.
             Select Case ContactID_ContactCategory
-                Case ContactCategoryEnum.none
+                Case ContactModel.ContactCategoryEnum.none
                     Return "None"
-                Case ContactCategoryEnum.user
+                Case ContactModel.ContactCategoryEnum.user
                     Return "User"
-                Case ContactCategoryEnum.XperiosTeacher
+                Case ContactModel.ContactCategoryEnum.XperiosTeacher
                     Return "XperiosTeacher"
-                Case ContactCategoryEnum.prospect
+                Case ContactModel.ContactCategoryEnum.prospect
                     Return "Prospect"
-                Case ContactCategoryEnum.centre
+                Case ContactModel.ContactCategoryEnum.centre
                     Return "Centre"
-                Case ContactCategoryEnum.repairer
+                Case ContactModel.ContactCategoryEnum.repairer
                     Return "Repairer"
-                Case ContactCategoryEnum.debtor
+                Case ContactModel.ContactCategoryEnum.debtor
                     Return "Debtor"
-                Case ContactCategoryEnum.parentGuardian
+                Case ContactModel.ContactCategoryEnum.parentGuardian
                     Return "ParentGuardian"
-                Case ContactCategoryEnum.teacher
+                Case ContactModel.ContactCategoryEnum.teacher
                     Return "Teacher"
                 ' XperiosTeacher2 shows the same text as XperiosTeacher, so the two look identical
                 ' on screen.
-                Case ContactCategoryEnum.XperiosTeacher2
+                Case ContactModel.ContactCategoryEnum.XperiosTeacher2
                     Return "XperiosTeacher"
-                Case ContactCategoryEnum.crediror
+                Case ContactModel.ContactCategoryEnum.crediror
                     Return "Crediror"
-                Case ContactCategoryEnum.pupil
+                Case ContactModel.ContactCategoryEnum.pupil
                     Return "Pupil"
-                Case ContactCategoryEnum.booker
+                Case ContactModel.ContactCategoryEnum.booker
                     Return "Booker"
-                Case ContactCategoryEnum.school
+                Case ContactModel.ContactCategoryEnum.school
                     Return "School"
-                Case ContactCategoryEnum.xperiosUser
+                Case ContactModel.ContactCategoryEnum.xperiosUser
                     Return "XperiosUser"
                 ' Any number outside the listed members gives an empty string rather than the raw
                 ' number.

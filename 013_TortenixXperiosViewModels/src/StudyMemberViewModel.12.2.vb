@@ -85,7 +85,7 @@ Partial Public Class StudyMemberViewModel
         Get
             Dim strResult As String = ""
             If Me.UserGetLabelDsc("PupilID_SEN", strResult) = False Then
-                Return [Shared].ViewModels.XperiosLanguage.GetLanguageString("SEN", "SEN")
+                Return XperiosLanguage.GetLanguageString("SEN", "SEN")
             Else
                 Return strResult
             End If

@@ -50,16 +50,16 @@ Public Class TeacherActivity_SelectTeacherActivitiesByTeacherViewModelCollection
     ''' <Summary>
     ''' Load List Assignments
     ''' </Summary>
-    Public Async Function GetItemsAsync(TeacherID As Guid) As Task(Of TortenixCore.ServerModelListReplyContext(Of Xperios.Models.TeacherActivity_SelectTeacherActivitiesByTeacherModel))
+    Public Async Function GetItemsAsync(TeacherID As Guid) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of Xperios.Models.TeacherActivity_SelectTeacherActivitiesByTeacherModel))
 
         ' The server reply is returned after loading, so the caller can inspect success and
         ' messages even when the rows were not replaced.
-        Dim ServerReply As TortenixCore.ServerModelListReplyContext(Of Xperios.Models.TeacherActivity_SelectTeacherActivitiesByTeacherModel) = Await New Xperios.DataProxy.TeacherActivityProxy(UseMaster, False).SelectTeacherActivitiesByTeacherAsync(TeacherID)
+        Dim ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Xperios.Models.TeacherActivity_SelectTeacherActivitiesByTeacherModel) = Await New Xperios.DataProxy.TeacherActivityProxy(UseMaster, False).SelectTeacherActivitiesByTeacherAsync(TeacherID)
         Await LoadListAsync(ServerReply)
         Return ServerReply
     End Function
 
-    Private Async Function LoadListAsync(ServerReply As TortenixCore.ServerModelListReplyContext(Of Xperios.Models.TeacherActivity_SelectTeacherActivitiesByTeacherModel)) As Task
+    Private Async Function LoadListAsync(ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Xperios.Models.TeacherActivity_SelectTeacherActivitiesByTeacherModel)) As Task
         ' On a failed reply the current rows are left in place rather than cleared, but the list
         ' is still refreshed below, so the caller should check Success on the returned reply.
         If ServerReply.Success Then

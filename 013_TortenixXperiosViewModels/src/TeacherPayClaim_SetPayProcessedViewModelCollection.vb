@@ -58,17 +58,17 @@ Public Class TeacherPayClaim_SetPayProcessedViewModelCollection
     ''' <summary>
     ''' Get all collection requested from the back end proxy
     ''' </summary>
-    Public Async Function GetItemsAsync(ByVal TeacherID As System.Guid) As System.Threading.Tasks.Task(Of Tortenix.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.TeacherPayClaim_SetPayProcessedModel))
+    Public Async Function GetItemsAsync(ByVal TeacherID As System.Guid) As System.Threading.Tasks.Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.TeacherPayClaim_SetPayProcessedModel))
         ' The reply is returned to the caller whether or not Success is True, so callers must
         ' check it themselves.
-        Dim ServerReply As Tortenix.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.TeacherPayClaim_SetPayProcessedModel) = Await New Tortenix.Xperios.DataProxy.TeacherPayClaimProxy(Me.UseMaster, False).SetPayProcessedAsync(TeacherID)
+        Dim ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.TeacherPayClaim_SetPayProcessedModel) = Await New Tortenix.Xperios.DataProxy.TeacherPayClaimProxy(Me.UseMaster, False).SetPayProcessedAsync(TeacherID)
         'Load list
         Await LoadListAsync(ServerReply)
         'Return reply
         Return ServerReply
     End Function
     'Load the collection of entities
-    Private Async Function LoadListAsync(ByVal ServerReply As Tortenix.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.TeacherPayClaim_SetPayProcessedModel)) As Task
+    Private Async Function LoadListAsync(ByVal ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.TeacherPayClaim_SetPayProcessedModel)) As Task
 
         ' A failed reply leaves the existing items in place. RefreshCollectionList still runs
         ' either way.

@@ -14,7 +14,7 @@ Partial Public Class TeacherViewModel
         Get
             ' Registration category flags stay visible when no user setting exists. The date
             ' and lookup fields below instead hide when empty on a new or updated record.
-            Select Case UserCodeCheckVisibility(NameOf(EWCRegistrationCategory_IndependentSpecialPost16InstitutionLearningSupportWorker))
+            Select Case UserCodeCheckVisibility("EWCRegistrationCategory_IndependentSpecialPost16InstitutionLearningSupportWorker")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -30,7 +30,7 @@ Partial Public Class TeacherViewModel
     End Property
     Public ReadOnly Property EWCRegistrationCategory_YouthWorker_Visible As Boolean
         Get
-            Select Case UserCodeCheckVisibility(NameOf(EWCRegistrationCategory_YouthWorker))
+            Select Case UserCodeCheckVisibility("EWCRegistrationCategory_YouthWorker")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -44,7 +44,7 @@ Partial Public Class TeacherViewModel
     End Property
     Public ReadOnly Property EWCRegistrationCategory_PrincipalsAndSeniorLeadersInFE_Visible As Boolean
         Get
-            Select Case UserCodeCheckVisibility(NameOf(EWCRegistrationCategory_PrincipalsAndSeniorLeadersInFE))
+            Select Case UserCodeCheckVisibility("EWCRegistrationCategory_PrincipalsAndSeniorLeadersInFE")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -58,7 +58,7 @@ Partial Public Class TeacherViewModel
     End Property
     Public ReadOnly Property EWCRegistrationCategory_IndependantSchoolTeacher_Visible As Boolean
         Get
-            Select Case UserCodeCheckVisibility(NameOf(EWCRegistrationCategory_IndependantSchoolTeacher))
+            Select Case UserCodeCheckVisibility("EWCRegistrationCategory_IndependantSchoolTeacher")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -72,7 +72,7 @@ Partial Public Class TeacherViewModel
     End Property
     Public ReadOnly Property EWCRegistrationCategory_FELearningSupportWorker_Visible As Boolean
         Get
-            Select Case UserCodeCheckVisibility(NameOf(EWCRegistrationCategory_FELearningSupportWorker))
+            Select Case UserCodeCheckVisibility("EWCRegistrationCategory_FELearningSupportWorker")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -86,7 +86,7 @@ Partial Public Class TeacherViewModel
     End Property
     Public ReadOnly Property EWCRegistrationCategory_SchoolLearningSupportWorker_Visible As Boolean
         Get
-            Select Case UserCodeCheckVisibility(NameOf(EWCRegistrationCategory_SchoolLearningSupportWorker))
+            Select Case UserCodeCheckVisibility("EWCRegistrationCategory_SchoolLearningSupportWorker")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -100,7 +100,7 @@ Partial Public Class TeacherViewModel
     End Property
     Public ReadOnly Property EWCRegistrationCategory_AdultLearningPractitioners_Visible As Boolean
         Get
-            Select Case UserCodeCheckVisibility(NameOf(EWCRegistrationCategory_AdultLearningPractitioners))
+            Select Case UserCodeCheckVisibility("EWCRegistrationCategory_AdultLearningPractitioners")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -114,7 +114,7 @@ Partial Public Class TeacherViewModel
     End Property
     Public ReadOnly Property EWCRegistrationCategory_IndependentSpecialPost16InstitutionTeacher_Visible As Boolean
         Get
-            Select Case UserCodeCheckVisibility(NameOf(EWCRegistrationCategory_IndependentSpecialPost16InstitutionTeacher))
+            Select Case UserCodeCheckVisibility("EWCRegistrationCategory_IndependentSpecialPost16InstitutionTeacher")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -128,7 +128,7 @@ Partial Public Class TeacherViewModel
     End Property
     Public ReadOnly Property EWCRegistrationCategory_YouthSupportWorker_Visible As Boolean
         Get
-            Select Case UserCodeCheckVisibility(NameOf(EWCRegistrationCategory_YouthSupportWorker))
+            Select Case UserCodeCheckVisibility("EWCRegistrationCategory_YouthSupportWorker")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -142,7 +142,7 @@ Partial Public Class TeacherViewModel
     End Property
     Public ReadOnly Property EWCRegistrationCategory_IndependentSchoolLearningSupportWorker_Visible As Boolean
         Get
-            Select Case UserCodeCheckVisibility(NameOf(EWCRegistrationCategory_IndependentSchoolLearningSupportWorker))
+            Select Case UserCodeCheckVisibility("EWCRegistrationCategory_IndependentSchoolLearningSupportWorker")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -156,7 +156,7 @@ Partial Public Class TeacherViewModel
     End Property
     Public ReadOnly Property EWCRegistrationCategory_WorkBasedLearningPractitioner_Visible As Boolean
         Get
-            Select Case UserCodeCheckVisibility(NameOf(EWCRegistrationCategory_WorkBasedLearningPractitioner))
+            Select Case UserCodeCheckVisibility("EWCRegistrationCategory_WorkBasedLearningPractitioner")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -170,7 +170,7 @@ Partial Public Class TeacherViewModel
     End Property
     Public ReadOnly Property EWCRegistrationCategory_FETeacher_Visible As Boolean
         Get
-            Select Case UserCodeCheckVisibility(NameOf(EWCRegistrationCategory_FETeacher))
+            Select Case UserCodeCheckVisibility("EWCRegistrationCategory_FETeacher")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show

@@ -59,17 +59,17 @@ Public Class TranslationLanguage_SelectByTranslationDscViewModelCollection
     ''' Get all collection requested from the back end proxy
     ''' </summary>
     Public Async Function GetItemsAsync(ByVal LanguageCode As String,
-        ByVal TranslationLanguageDsc As String) As System.Threading.Tasks.Task(Of Tortenix.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.TranslationLanguage_SelectByTranslationDscModel))
+        ByVal TranslationLanguageDsc As String) As System.Threading.Tasks.Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.TranslationLanguage_SelectByTranslationDscModel))
         ' A new proxy is built on each call using the current UseMaster value. The reply is
         ' returned even when Success is False.
-        Dim ServerReply As Tortenix.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.TranslationLanguage_SelectByTranslationDscModel) = Await New Tortenix.Xperios.DataProxy.TranslationLanguageProxy(Me.UseMaster, False).SelectByTranslationDscAsync(LanguageCode, TranslationLanguageDsc)
+        Dim ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.TranslationLanguage_SelectByTranslationDscModel) = Await New Tortenix.Xperios.DataProxy.TranslationLanguageProxy(Me.UseMaster, False).SelectByTranslationDscAsync(LanguageCode, TranslationLanguageDsc)
         'Load list
         Await LoadListAsync(ServerReply)
         'Return reply
         Return ServerReply
     End Function
     'Load the collection of entities
-    Private Async Function LoadListAsync(ByVal ServerReply As Tortenix.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.TranslationLanguage_SelectByTranslationDscModel)) As Task
+    Private Async Function LoadListAsync(ByVal ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.TranslationLanguage_SelectByTranslationDscModel)) As Task
 
         ' A failed reply keeps the previous items. RefreshCollectionList still runs afterwards.
         If ServerReply.Success = True Then

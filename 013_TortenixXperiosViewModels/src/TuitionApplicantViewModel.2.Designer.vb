@@ -15,7 +15,7 @@ Partial Public Class TuitionApplicantViewModel
         Get
             Dim str As String = ""
             If UserGetLabelDsc("ServiceType_ProgressPupils", str) Then Return str
-            Return [Shared].ViewModels.XperiosLanguage.GetLanguageString("ProgressPupils", "Progress Pupils")
+            Return XperiosLanguage.GetLanguageString("ProgressPupils", "Progress Pupils")
         End Get
     End Property
     Public ReadOnly Property ServiceType_ProgressPupils_Visible As Boolean
@@ -43,7 +43,7 @@ Partial Public Class TuitionApplicantViewModel
         Get
             Dim str As String = ""
             If UserGetLabelDsc("ServiceType_ProgressPupilsAutomatically", str) Then Return str
-            Return [Shared].ViewModels.XperiosLanguage.GetLanguageString("ProgressPupilsAutomatically", "Progress Pupils Automatically")
+            Return XperiosLanguage.GetLanguageString("ProgressPupilsAutomatically", "Progress Pupils Automatically")
         End Get
     End Property
     Public ReadOnly Property ServiceType_ProgressPupilsAutomatically_Visible As Boolean
@@ -71,7 +71,7 @@ Partial Public Class TuitionApplicantViewModel
         Get
             Dim str As String = ""
             If UserGetLabelDsc("ServiceType_ProgressPupilsReminderPeriod", str) Then Return str
-            Return [Shared].ViewModels.XperiosLanguage.GetLanguageString("ProgressPupilsReminderPeriod", "Progress Pupils Reminder Period")
+            Return XperiosLanguage.GetLanguageString("ProgressPupilsReminderPeriod", "Progress Pupils Reminder Period")
         End Get
     End Property
     Public ReadOnly Property ServiceType_ProgressPupilsReminderPeriod_Visible As Boolean
@@ -101,7 +101,7 @@ Partial Public Class TuitionApplicantViewModel
         Get
             Dim str As String = ""
             If UserGetLabelDsc("ServiceType_ProgressPupilsTimeLimit", str) Then Return str
-            Return [Shared].ViewModels.XperiosLanguage.GetLanguageString("ProgressPupilsTimeLimit", "Progress Pupils Time Limit")
+            Return XperiosLanguage.GetLanguageString("ProgressPupilsTimeLimit", "Progress Pupils Time Limit")
         End Get
     End Property
     Public ReadOnly Property ServiceType_ProgressPupilsTimeLimit_Visible As Boolean
@@ -129,7 +129,7 @@ Partial Public Class TuitionApplicantViewModel
         Get
             Dim str As String = ""
             If UserGetLabelDsc("ServiceType_ShowSLAsByTerm", str) Then Return str
-            Return [Shared].ViewModels.XperiosLanguage.GetLanguageString("ShowSLAsByTerm", "Show SLAs By Term")
+            Return XperiosLanguage.GetLanguageString("ShowSLAsByTerm", "Show SLAs By Term")
         End Get
     End Property
     Public ReadOnly Property ServiceType_ShowSLAsByTerm_Visible As Boolean
@@ -157,7 +157,7 @@ Partial Public Class TuitionApplicantViewModel
         Get
             Dim str As String = ""
             If UserGetLabelDsc("ServiceType_ProgressPupilsDiscountsReApply", str) Then Return str
-            Return [Shared].ViewModels.XperiosLanguage.GetLanguageString("ProgressPupilsDiscountsReApply", "Progress Pupils Discounts Re Apply")
+            Return XperiosLanguage.GetLanguageString("ProgressPupilsDiscountsReApply", "Progress Pupils Discounts Re Apply")
         End Get
     End Property
     Public ReadOnly Property ServiceType_ProgressPupilsDiscountsReApply_Visible As Boolean

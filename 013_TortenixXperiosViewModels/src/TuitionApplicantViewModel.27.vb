@@ -833,4 +833,13 @@ Partial Public Class TuitionApplicantViewModel
 	  End Get
 	End Property
 
+	''' <summary>
+	''' A user label override wins; otherwise the given default label is used.
+	''' </summary>
+	Private Function GetLabelDsc(PropertyName As String, DefaultLabel As String) As String
+		Dim OverRide As String = ""
+		If UserGetLabelDsc(PropertyName, OverRide) Then Return OverRide
+		Return DefaultLabel
+	End Function
+
 End Class

@@ -16,7 +16,7 @@ Partial Public Class TuitionApplicantViewModel
     Public ReadOnly Property TeacherID_EWCRegistrationCategory_FETeacher_Visible As Boolean
         Get
             'Populate the switch here to make the condition statement instant in .xhtml
-            Select Case UserCodeCheckVisibility(NameOf(TeacherID_EWCRegistrationCategory_FETeacher))
+            Select Case UserCodeCheckVisibility("TeacherID_EWCRegistrationCategory_FETeacher")
                 ' Hide wins over both the value and the view mode.
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False

@@ -73,7 +73,7 @@ Partial Public Class TuitionApplicantViewModel
         ' an empty Nullable.
         If (m_ActivityPlan_ActivityPlanLK Is Nothing OrElse m_ActivityPlan_ActivityPlanLK.ID <> ActivityPlan) Then
             Dim proxy As Xperios.DataProxy.ActivityPlanProxy = New Xperios.DataProxy.ActivityPlanProxy(UseMaster, False)
-            Dim reply As Xperios.Models.ServerLKModelReplyContext(Of Xperios.Models.LKActivityPlanModel) = Await proxy.ActivityPlanLookupItemAsync(ActivityPlan.Value)
+            Dim reply As Tortenix.Xperios.Core.ServerLKModelReplyContext(Of Xperios.Models.LKActivityPlanModel) = Await proxy.ActivityPlanLookupItemAsync(ActivityPlan.Value)
 
             ' A failed lookup leaves the cached value as it was and raises no change
             ' notifications, so the previous entry, or Nothing, stays in place.
@@ -98,7 +98,7 @@ Partial Public Class TuitionApplicantViewModel
         ' is cached.
         If (m_Booker_BookerLK Is Nothing OrElse m_Booker_BookerLK.ID <> Booker) Then
             Dim proxy As Xperios.DataProxy.BookerProxy = New Xperios.DataProxy.BookerProxy(UseMaster, False)
-            Dim reply As Xperios.Models.ServerLKModelReplyContext(Of Xperios.Models.LKBookerModel) = Await proxy.BookerLookupItemAsync(Booker.Value)
+            Dim reply As Tortenix.Xperios.Core.ServerLKModelReplyContext(Of Xperios.Models.LKBookerModel) = Await proxy.BookerLookupItemAsync(Booker.Value)
 
             If (Not reply.Success) Then
                 DisplayErrorMessage("Lookup Booker", reply.ErrorContext, Nothing)
@@ -115,7 +115,7 @@ Partial Public Class TuitionApplicantViewModel
     Private Async Function loadVenueContactID_ContactLK() As Task
 
         If (m_VenueContactID_ContactLK Is Nothing OrElse m_VenueContactID_ContactLK.ID <> VenueContactID) Then
-            Dim reply As Xperios.Models.ServerLKModelReplyContext(Of Xperios.Models.LKContactModel) = Await (New Xperios.DataProxy.ContactProxy(UseMaster, False)).ContactLookupItemAsync(VenueContactID)
+            Dim reply As Tortenix.Xperios.Core.ServerLKModelReplyContext(Of Xperios.Models.LKContactModel) = Await (New Xperios.DataProxy.ContactProxy(UseMaster, False)).ContactLookupItemAsync(VenueContactID)
 
             If (Not reply.Success) Then
                 DisplayErrorMessage("Lookup Contact", reply.ErrorContext, Nothing)
@@ -134,7 +134,7 @@ Partial Public Class TuitionApplicantViewModel
         ' Same caching rule: Debtor must have a value when nothing is cached.
         If (m_Debtor_DebtorLK Is Nothing OrElse m_Debtor_DebtorLK.ID <> Debtor) Then
             Dim proxy As Xperios.DataProxy.DebtorProxy = New Xperios.DataProxy.DebtorProxy(UseMaster, False)
-            Dim reply As Xperios.Models.ServerLKModelReplyContext(Of Xperios.Models.LKDebtorModel) = Await proxy.DebtorLookupItemAsync(Debtor.Value)
+            Dim reply As Tortenix.Xperios.Core.ServerLKModelReplyContext(Of Xperios.Models.LKDebtorModel) = Await proxy.DebtorLookupItemAsync(Debtor.Value)
 
             If (Not reply.Success) Then
                 DisplayErrorMessage("Lookup Debtor", reply.ErrorContext, Nothing)

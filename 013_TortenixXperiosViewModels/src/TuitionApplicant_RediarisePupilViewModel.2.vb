@@ -51,7 +51,7 @@ Partial Public Class TuitionApplicant_RediarisePupilViewModel
     Get
       Dim tempRet As String = ""
       If Not UserGetLabelDsc(NameOf(NoOfDiaryRecordsAdded), tempRet) Then
-        Return [Shared].ViewModels.XperiosLanguage.GetLanguageString(NameOf(NoOfDiaryRecordsAdded), "No Of Diary Records Added")
+        Return XperiosLanguage.GetLanguageString(NameOf(NoOfDiaryRecordsAdded), "No Of Diary Records Added")
         End If
       Return tempRet
     End Get

@@ -73,7 +73,7 @@ Partial Public Class TuitionApplicant_RemoveApplicantWithIntegrityViewModel
     Get
       Dim tempRet As String = ""
       If Not UserGetLabelDsc(NameOf(ErrorMessage), tempRet) Then
-        Return [Shared].ViewModels.XperiosLanguage.GetLanguageString(NameOf(ErrorMessage), "Error Message")
+        Return XperiosLanguage.GetLanguageString(NameOf(ErrorMessage), "Error Message")
         End If
       Return tempRet
     End Get
@@ -157,7 +157,7 @@ Partial Public Class TuitionApplicant_RemoveApplicantWithIntegrityViewModel
     Get
       Dim tempRet As String = ""
       If Not UserGetLabelDsc(NameOf(ErrorNumber), tempRet) Then
-        Return [Shared].ViewModels.XperiosLanguage.GetLanguageString(NameOf(ErrorNumber), "Error Number")
+        Return XperiosLanguage.GetLanguageString(NameOf(ErrorNumber), "Error Number")
         End If
       Return tempRet
     End Get

@@ -56,16 +56,16 @@ Partial Public Class TuitionApplicant_RemoveApplicantWithIntegrityViewModelColle
     
   End Function
   
-  Public Async Function GetItemsAsync(ByVal TuitionApplicant As System.Guid) As Task(Of Tortenix.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.TuitionApplicant_RemoveApplicantWithIntegrityModel))
+  Public Async Function GetItemsAsync(ByVal TuitionApplicant As System.Guid) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.TuitionApplicant_RemoveApplicantWithIntegrityModel))
     ' The reply is returned whether or not it succeeded, so callers must check Success
     ' themselves.
-    Dim ServerReply As Tortenix.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.TuitionApplicant_RemoveApplicantWithIntegrityModel) = Await New Tortenix.Xperios.DataProxy.TuitionApplicantProxy(Me.UseMaster, False).RemoveApplicantWithIntegrityAsync(TuitionApplicant)
+    Dim ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.TuitionApplicant_RemoveApplicantWithIntegrityModel) = Await New Tortenix.Xperios.DataProxy.TuitionApplicantProxy(Me.UseMaster, False).RemoveApplicantWithIntegrityAsync(TuitionApplicant)
     Await LoadListAsync(ServerReply)
     Return ServerReply
     
   End Function
   
-  Private Async Function LoadListAsync(ByVal ServerReply As Tortenix.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.TuitionApplicant_RemoveApplicantWithIntegrityModel)) As Task
+  Private Async Function LoadListAsync(ByVal ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.TuitionApplicant_RemoveApplicantWithIntegrityModel)) As Task
     ' On failure the current list is kept unchanged, but the refresh below still runs.
     If ServerReply.Success Then
       ' Each item adds itself through Attach:=True, so the list is cleared first to avoid

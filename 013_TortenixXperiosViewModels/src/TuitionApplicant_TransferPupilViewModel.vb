@@ -137,7 +137,7 @@ Partial Public Class TuitionApplicant_TransferPupilViewModel
     Get
       Dim Lab As String = ""
       If Not UserGetLabelDsc("ErrorMessage", Lab) Then
-        Lab = [Shared].ViewModels.XperiosLanguage.GetLanguageString("ErrorMessage", "Error Message")
+        Lab = XperiosLanguage.GetLanguageString("ErrorMessage", "Error Message")
       End If
       Return Lab
     End Get
@@ -200,7 +200,7 @@ Partial Public Class TuitionApplicant_TransferPupilViewModel
     Get
       Dim Lab As String = ""
       If Not UserGetLabelDsc("ErrorNumber", Lab) Then
-        Lab = [Shared].ViewModels.XperiosLanguage.GetLanguageString("ErrorNumber", "Error Number")
+        Lab = XperiosLanguage.GetLanguageString("ErrorNumber", "Error Number")
       End If
       Return Lab
     End Get
@@ -278,7 +278,7 @@ Partial Public Class TuitionApplicant_TransferPupilViewModel
     Get
       Dim Lab As String = ""
       If Not UserGetLabelDsc("NoOfDiaryRecordsAdded", Lab) Then
-        Lab = [Shared].ViewModels.XperiosLanguage.GetLanguageString("NoOfDiaryRecordsAdded", "No Of Diary Records Added")
+        Lab = XperiosLanguage.GetLanguageString("NoOfDiaryRecordsAdded", "No Of Diary Records Added")
       End If
       Return Lab
     End Get

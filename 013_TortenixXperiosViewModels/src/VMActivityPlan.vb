@@ -32,7 +32,7 @@ Partial Public Class ActivityPlanViewModelCollection
 
         Dim lk As New LKActivityPlanViewModel With {.LKActivityPlanModel = svr.Model}
 
-        vm = New ActivityPlanViewModel(Me, _ShowBusy:=True, ActivityPlanModel:=Nothing, LKActivityPlanViewModel:=lk, False)
+        vm = New ActivityPlanViewModel(Me, True, Nothing, lk, False)
 
         Dim s As Core.ServerReplyContext = Await vm.LoadCurrentYearActivityPlanYearLookupAsync(Me.LKAcademicYearViewModel)
         If Not s.Success Then Return s
@@ -70,7 +70,7 @@ Partial Public Class ActivityPlanViewModelCollection
       If vm Is Nothing Then
         Dim lk As New LKActivityPlanViewModel With {.LKActivityPlanModel = model}
 
-        vm = New ActivityPlanViewModel(Me, _ShowBusy:=True, ActivityPlanModel:=Nothing, LKActivityPlanViewModel:=lk, False)
+        vm = New ActivityPlanViewModel(Me, True, Nothing, lk, False)
       End If
 
       Dim ctx As Core.ServerReplyContext = Await vm.LoadActivityPlanSummaryAsync
@@ -102,7 +102,7 @@ Partial Public Class ActivityPlanViewModelCollection
       If vm Is Nothing Then
         Dim lk As New LKActivityPlanViewModel With {.LKActivityPlanModel = model}
 
-        vm = New ActivityPlanViewModel(Me, _ShowBusy:=True, ActivityPlanModel:=Nothing, LKActivityPlanViewModel:=lk, False)
+        vm = New ActivityPlanViewModel(Me, True, Nothing, lk, False)
       End If
 
       Dim ctx As Core.ServerReplyContext = Await vm.LoadActivityPlanSummaryAsync

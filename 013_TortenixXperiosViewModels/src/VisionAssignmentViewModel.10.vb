@@ -28,7 +28,7 @@ Partial Public Class VisionAssignmentViewModel
                 ' flags' numeric values. For example, SchoolTeacher plus FETeacher gives
                 ' "SchoolTeacher And FE Teacher". If no test matches, the result is an empty
                 ' string.
-                If (Partner_EWCRegistrationCategory And LK_EWCRegistrationCategoryType.None) <> 0 Then
+                If (Partner_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.None) <> 0 Then
                     If TempFormatted <> "" Then
                         TempFormatted &= " And "
                     End If
@@ -38,79 +38,79 @@ Partial Public Class VisionAssignmentViewModel
                     ' this text.
                     TempFormatted &= "None"
                 End If
-                If (Partner_EWCRegistrationCategory And LK_EWCRegistrationCategoryType.SchoolTeacher) <> 0 Then
+                If (Partner_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.SchoolTeacher) <> 0 Then
                     If TempFormatted <> "" Then
                         TempFormatted &= " And "
                     End If
                     TempFormatted &= "SchoolTeacher"
                 End If
-                If (Partner_EWCRegistrationCategory And LK_EWCRegistrationCategoryType.IndependentSpecialPost16InstitutionLearningSupportWorker) <> 0 Then
+                If (Partner_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.IndependentSpecialPost16InstitutionLearningSupportWorker) <> 0 Then
                     If TempFormatted <> "" Then
                         TempFormatted &= " And "
                     End If
                     TempFormatted &= "Independent Special Post-16 Institution Learning Support Worker"
                 End If
-                If (Partner_EWCRegistrationCategory And LK_EWCRegistrationCategoryType.YouthWorker) <> 0 Then
+                If (Partner_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.YouthWorker) <> 0 Then
                     If TempFormatted <> "" Then
                         TempFormatted &= " And "
                     End If
                     TempFormatted &= "Youth Worker"
                 End If
-                If (Partner_EWCRegistrationCategory And LK_EWCRegistrationCategoryType.PrincipalsAndSeniorLeadersInFE) <> 0 Then
+                If (Partner_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.PrincipalsAndSeniorLeadersInFE) <> 0 Then
                     If TempFormatted <> "" Then
                         TempFormatted &= " And "
                     End If
                     TempFormatted &= "Principals and senior leaders in further education"
                 End If
-                If (Partner_EWCRegistrationCategory And LK_EWCRegistrationCategoryType.IndependantSchoolTeacher) <> 0 Then
+                If (Partner_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.IndependantSchoolTeacher) <> 0 Then
                     If TempFormatted <> "" Then
                         TempFormatted &= " And "
                     End If
                     TempFormatted &= "IndependantSchoolTeacher"
                 End If
-                If (Partner_EWCRegistrationCategory And LK_EWCRegistrationCategoryType.FELearningSupportWorker) <> 0 Then
+                If (Partner_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.FELearningSupportWorker) <> 0 Then
                     If TempFormatted <> "" Then
                         TempFormatted &= " And "
                     End If
                     TempFormatted &= "FE Learning Support Worker"
                 End If
-                If (Partner_EWCRegistrationCategory And LK_EWCRegistrationCategoryType.SchoolLearningSupportWorker) <> 0 Then
+                If (Partner_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.SchoolLearningSupportWorker) <> 0 Then
                     If TempFormatted <> "" Then
                         TempFormatted &= " And "
                     End If
                     TempFormatted &= "School Learning Support Worker"
                 End If
-                If (Partner_EWCRegistrationCategory And LK_EWCRegistrationCategoryType.AdultLearningPractitioners) <> 0 Then
+                If (Partner_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.AdultLearningPractitioners) <> 0 Then
                     If TempFormatted <> "" Then
                         TempFormatted &= " And "
                     End If
                     TempFormatted &= "Adult learning practitioners"
                 End If
-                If (Partner_EWCRegistrationCategory And LK_EWCRegistrationCategoryType.IndependentSpecialPost16InstitutionTeacher) <> 0 Then
+                If (Partner_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.IndependentSpecialPost16InstitutionTeacher) <> 0 Then
                     If TempFormatted <> "" Then
                         TempFormatted &= " And "
                     End If
                     TempFormatted &= "Independent Special Post-16 Institution Teacher"
                 End If
-                If (Partner_EWCRegistrationCategory And LK_EWCRegistrationCategoryType.YouthSupportWorker) <> 0 Then
+                If (Partner_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.YouthSupportWorker) <> 0 Then
                     If TempFormatted <> "" Then
                         TempFormatted &= " And "
                     End If
                     TempFormatted &= "Youth Support Worker"
                 End If
-                If (Partner_EWCRegistrationCategory And LK_EWCRegistrationCategoryType.IndependentSchoolLearningSupportWorker) <> 0 Then
+                If (Partner_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.IndependentSchoolLearningSupportWorker) <> 0 Then
                     If TempFormatted <> "" Then
                         TempFormatted &= " And "
                     End If
                     TempFormatted &= "Independent School Learning Support Worker"
                 End If
-                If (Partner_EWCRegistrationCategory And LK_EWCRegistrationCategoryType.WorkBasedLearningPractitioner) <> 0 Then
+                If (Partner_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.WorkBasedLearningPractitioner) <> 0 Then
                     If TempFormatted <> "" Then
                         TempFormatted &= " And "
                     End If
                     TempFormatted &= "Work Based Learning Practitioner"
                 End If
-                If (Partner_EWCRegistrationCategory And LK_EWCRegistrationCategoryType.FETeacher) <> 0 Then
+                If (Partner_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.FETeacher) <> 0 Then
                     If TempFormatted <> "" Then
                         TempFormatted &= " And "
                     End If

@@ -21,61 +21,61 @@ Partial Public Class VisionAssignmentViewModel
       ' A user formatting hook takes priority. When it reports True, fVal is returned as it
       ' stands after the call and no category names are appended.
       If UserGetFormattedValue("Moderator_EWCRegistrationCategory", fVal) = False Then
-        If (Moderator_EWCRegistrationCategory And EWCRegistration_Category_enum.None) > 0 Then
+        If (Moderator_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.None) > 0 Then
           ' The separator is added only once fVal already holds a name. A single flag therefore
           ' gives no leading " And ", and three flags give exactly two separators.
           If fVal <> "" Then fVal += " And "
           fVal += "None"
         End If
-        If (Moderator_EWCRegistrationCategory And EWCRegistration_Category_enum.SchoolTeacher) > 0 Then
+        If (Moderator_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.SchoolTeacher) > 0 Then
           If fVal <> "" Then fVal += " And "
           fVal += "SchoolTeacher"
         End If
-        If (Moderator_EWCRegistrationCategory And EWCRegistration_Category_enum.IndependentSpecialPost16InstitutionLearningSupportWorker) > 0 Then
+        If (Moderator_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.IndependentSpecialPost16InstitutionLearningSupportWorker) > 0 Then
           If fVal <> "" Then fVal += " And "
           fVal += "Independent Special Post-16 Institution Learning Support Worker"
         End If
-        If (Moderator_EWCRegistrationCategory And EWCRegistration_Category_enum.YouthWorker) > 0 Then
+        If (Moderator_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.YouthWorker) > 0 Then
           If fVal <> "" Then fVal += " And "
           fVal += "Youth Worker"
         End If
-        If (Moderator_EWCRegistrationCategory And EWCRegistration_Category_enum.PrincipalsAndSeniorLeadersInFE) > 0 Then
+        If (Moderator_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.PrincipalsAndSeniorLeadersInFE) > 0 Then
           If fVal <> "" Then fVal += " And "
           fVal += "Principals and senior leaders in further education"
         End If
-        If (Moderator_EWCRegistrationCategory And EWCRegistration_Category_enum.IndependantSchoolTeacher) > 0 Then
+        If (Moderator_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.IndependantSchoolTeacher) > 0 Then
           If fVal <> "" Then fVal += " And "
           fVal += "IndependantSchoolTeacher"
         End If
-        If (Moderator_EWCRegistrationCategory And EWCRegistration_Category_enum.FELearningSupportWorker) > 0 Then
+        If (Moderator_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.FELearningSupportWorker) > 0 Then
           If fVal <> "" Then fVal += " And "
           fVal += "FE Learning Support Worker"
         End If
-        If (Moderator_EWCRegistrationCategory And EWCRegistration_Category_enum.SchoolLearningSupportWorker) > 0 Then
+        If (Moderator_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.SchoolLearningSupportWorker) > 0 Then
           If fVal <> "" Then fVal += " And "
           fVal += "School Learning Support Worker"
         End If
-        If (Moderator_EWCRegistrationCategory And EWCRegistration_Category_enum.AdultLearningPractitioners) > 0 Then
+        If (Moderator_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.AdultLearningPractitioners) > 0 Then
           If fVal <> "" Then fVal += " And "
           fVal += "Adult learning practitioners"
         End If
-        If (Moderator_EWCRegistrationCategory And EWCRegistration_Category_enum.IndependentSpecialPost16InstitutionTeacher) > 0 Then
+        If (Moderator_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.IndependentSpecialPost16InstitutionTeacher) > 0 Then
           If fVal <> "" Then fVal += " And "
           fVal += "Independent Special Post-16 Institution Teacher"
         End If
-        If (Moderator_EWCRegistrationCategory And EWCRegistration_Category_enum.YouthSupportWorker) > 0 Then
+        If (Moderator_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.YouthSupportWorker) > 0 Then
           If fVal <> "" Then fVal += " And "
           fVal += "Youth Support Worker"
         End If
-        If (Moderator_EWCRegistrationCategory And EWCRegistration_Category_enum.IndependentSchoolLearningSupportWorker) > 0 Then
+        If (Moderator_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.IndependentSchoolLearningSupportWorker) > 0 Then
           If fVal <> "" Then fVal += " And "
           fVal += "Independent School Learning Support Worker"
         End If
-        If (Moderator_EWCRegistrationCategory And EWCRegistration_Category_enum.WorkBasedLearningPractitioner) > 0 Then
+        If (Moderator_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.WorkBasedLearningPractitioner) > 0 Then
           If fVal <> "" Then fVal += " And "
           fVal += "Work Based Learning Practitioner"
         End If
-        If (Moderator_EWCRegistrationCategory And EWCRegistration_Category_enum.FETeacher) > 0 Then
+        If (Moderator_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.FETeacher) > 0 Then
           If fVal <> "" Then fVal += " And "
           fVal += "FE Teacher"
         End If

@@ -508,35 +508,35 @@ Partial Public Class WorkingTimeViewModel
                 ' The returned texts are the enum member names as written and are not passed
                 ' through XperiosLanguage, unlike the labels.
                 Select Case ContactID_ContactCategory
-                    Case ContactCategoryEnum.None
+                    Case ContactModel.ContactCategoryEnum.None
                         Return "None"
-                    Case ContactCategoryEnum.User
+                    Case ContactModel.ContactCategoryEnum.User
                         Return "User"
-                    Case ContactCategoryEnum.XperiosTeacher
+                    Case ContactModel.ContactCategoryEnum.XperiosTeacher
                         Return "XperiosTeacher"
-                    Case ContactCategoryEnum.Prospect
+                    Case ContactModel.ContactCategoryEnum.Prospect
                         Return "Prospect"
-                    Case ContactCategoryEnum.Centre
+                    Case ContactModel.ContactCategoryEnum.Centre
                         Return "Centre"
-                    Case ContactCategoryEnum.Repairer
+                    Case ContactModel.ContactCategoryEnum.Repairer
                         Return "Repairer"
-                    Case ContactCategoryEnum.Debtor
+                    Case ContactModel.ContactCategoryEnum.Debtor
                         Return "Debtor"
-                    Case ContactCategoryEnum.ParentGuardian
+                    Case ContactModel.ContactCategoryEnum.ParentGuardian
                         Return "ParentGuardian"
-                    Case ContactCategoryEnum.Teacher
+                    Case ContactModel.ContactCategoryEnum.Teacher
                         Return "Teacher"
-                    Case ContactCategoryEnum.XperiosCustomer
+                    Case ContactModel.ContactCategoryEnum.XperiosCustomer
                         Return "XperiosCustomer"
-                    Case ContactCategoryEnum.Creditor
+                    Case ContactModel.ContactCategoryEnum.Creditor
                         Return "Creditor"
-                    Case ContactCategoryEnum.Pupil
+                    Case ContactModel.ContactCategoryEnum.Pupil
                         Return "Pupil"
-                    Case ContactCategoryEnum.Booker
+                    Case ContactModel.ContactCategoryEnum.Booker
                         Return "Booker"
-                    Case ContactCategoryEnum.School
+                    Case ContactModel.ContactCategoryEnum.School
                         Return "School"
-                    Case ContactCategoryEnum.XperiosUser
+                    Case ContactModel.ContactCategoryEnum.XperiosUser
                         Return "XperiosUser"
                     ' An integer that matches no listed member formats as an empty string.
                     Case Else

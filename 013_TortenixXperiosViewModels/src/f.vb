@@ -49,6 +49,11 @@ Partial Public Class ActivityPlanViewModelCollection
 
         FindVenueMode = 5
         EditRecurrenceMode = 6
+        ' Spellings the callers use for the blank mode.
+        NoMode = 0
+        [None] = 0
+        NotSet = 0
+        PupilAllocate = 7
     End Enum
 
     ''' <summary>
@@ -64,10 +69,11 @@ Partial Public Class ActivityPlanViewModelCollection
     End Enum
 
 
-    Public Enum TabIndexEnum
+    Public Enum ActivityPlanTabEnum
         Detail = 0
         Schedule = 1
         Pupils = 2
+        Participants = 2
         Attendance = 3
         Statistics = 4
     End Enum

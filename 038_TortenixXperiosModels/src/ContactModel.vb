@@ -459,6 +459,10 @@ Public Class ContactModel
     School = 8
     <Description("XperiosUser")>
     XperiosUser = 8192
+    ' The names the descriptions above keep, and the parent of a school activity sign-up.
+    XperiosTeacher2 = XperiosCustomer
+    Crediror = Creditor
+    Parent = ParentGuardian
   End Enum
 
 #End Region

@@ -531,6 +531,19 @@ Public Class MessageContentTemplateModel
         <Description("Generic")>
         Generic = 999999
 
+        ' The names the pupil activity withdrawal, invitation and SLA screens use.
+        AuditionWithdrawal = AuditionWithdrawalProcessed
+        ExamSessionWithdrawal = ExamWithdrawalProcessed
+        GroupWithdrawal = GroupWithdrawalProcessed
+        StudyWithdrawal = StudyWithdrawalProcessed
+        TuitionWithdrawal = TuitionWithdrawalProcessed
+        EventDelegateCancelBooking = EventWithdrawalProcessed
+        ResourceTermination = HireWithdrawalProcessed
+        Invitation = UserInvite
+        ZendevioInvitation = IndividualInvite
+        OrganisationZendevioInvitation = OrganisationInvite
+        EmailBody = RequestSLASigning
+
     End Enum
 
     ''' <summary>

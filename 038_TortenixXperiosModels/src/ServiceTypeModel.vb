@@ -122,6 +122,17 @@ Public Class ServiceTypeModel
         Home1To1 = Home1to1Tuition
         PupVenueHire = PupilResourceHire
         OrgVenueHire = OrganisationResourceHire
+        EventDelegate = Events
+        StudyMember = Study
+        GroupMember = GroupMembership
+        ExamSessionApplicant = ExamsSessions
+        ' The service type and prospectus item screens' names: the two hire categories by whom
+        ' they are let to (venue space to individuals, equipment to organisations).
+        Tuition = CentreDirectTuition
+        Membership = GroupMembership
+        Resources = PupilResourceHire
+        VenueSpace = PupilResourceHire
+        Equipment = OrganisationResourceHire
     End Enum
     Public Enum ServiceTypeCategorySetEnum
         AllServiceTypeCategory = 1
@@ -136,6 +147,15 @@ Public Class ServiceTypeModel
         GroupServiceTypeCategory = 10
         ResourceHireServiceTypeCategory = 11
         StudyServiceTypeCategory = 12
+        ' The pupil activity toolbar's names; Pupil gets every category's tools.
+        All = AllServiceTypeCategory
+        Pupil = AllServiceTypeCategory
+        Provision = TuitionApplicantServiceTypeCategory
+        Audition = AuditionServiceTypeCategory
+        Group = GroupServiceTypeCategory
+        Resource = ResourceHireServiceTypeCategory
+        Study = StudyServiceTypeCategory
+        StudyMember = StudyServiceTypeCategory
     End Enum
 
     ''' <summary>

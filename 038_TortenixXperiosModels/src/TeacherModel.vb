@@ -342,6 +342,10 @@ Public Class TeacherModel
 		WorkBasedLearningPractitioner = 64
 		<Description("FE Teacher")>
 		FETeacher = 8
+		' The spellings some view models use.
+		IndependantSchoolLearningSupportWorker = IndependentSchoolLearningSupportWorker
+		IndependantSpecialPost16InstitutionLearningSupportWorker = IndependentSpecialPost16InstitutionLearningSupportWorker
+		PrincipalsAndSeniorLeadersInFurtherEducation = PrincipalsAndSeniorLeadersInFE
 	End Enum
 
 End Class
