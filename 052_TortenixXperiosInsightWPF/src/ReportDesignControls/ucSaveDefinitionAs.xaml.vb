@@ -384,7 +384,7 @@ Partial Public Class ucSaveDefinitionAs
                             Else
                                 strNewFileName = strNewFileName & Me.DefinitionName & ".tplx"
                             End If
-                        ElseIf vmInsightDocument.Design.ReportLayoutType = ViewModels.ReportLayoutTypeEnum.Listing Then
+                        ElseIf vmInsightDocument.Design.ReportLayoutType = Tortenix.Core.ViewModels.ReportLayoutTypeEnum.Listing Then
                             If Mid(Me.DefinitionName.ToLower, Len(Me.txtDefinitionName.Text) - 4) = ".rptx" Then
                                 strNewFileName = strNewFileName & Me.DefinitionName
                             Else
