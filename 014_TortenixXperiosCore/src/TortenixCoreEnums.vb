@@ -1169,6 +1169,7 @@ Public Class TortenixCoreEnums
         ViewList = ListMode
         Lookup = LookupMode
         Look = LookupMode
+        LookupTable = LookupMode
         LookupEditor = LookupMode
         LookupSearchMode = LookupMode
         LookupView = LookupMode
@@ -1194,6 +1195,8 @@ Public Class TortenixCoreEnums
         SearchView = SearchMode
         _Record_ = ViewMode
         AbstractView = ViewMode
+        NoRecordSelected = ViewMode
+        CurrentItem = ViewMode
         Access = ViewMode
         All = ViewMode
         AllDataFields = ViewMode

@@ -594,7 +594,7 @@ Partial Public Class ActivityPlanViewModel
                 If Attached Then
                     ParentCollection.Modified = True
                 Else
-                    DirectCast(Me, CommonViewModel).Modified = True
+                    Me.Modified = True
                 End If
             End If
         End Set

@@ -42,7 +42,7 @@ Partial Public Class ActivityRateViewModel
     Public Sub New(ByVal ParentRecordCardViewModel As IRecordCardBaseViewModel, ByVal ParentContainerViewModel As IContainerViewModel, Optional ByVal ViewModel As ICommonViewModel = Nothing)
          Me.ParentRecordCardViewModel = ParentRecordCardViewModel
 		 Me.ParentContainerViewModel = ParentContainerViewModel
-		 If ViewModel Is Nothing Then ParentViewModel = ParentRecordCardViewModel Else ParentViewModel = ViewModel
+		 If ViewModel Is Nothing Then ParentViewModel = ParentRecordCardViewModel Else ParentViewModel = CType(ViewModel, IUpdateableViewModel)
 			
 	End Sub
 

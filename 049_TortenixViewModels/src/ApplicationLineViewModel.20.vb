@@ -50,7 +50,7 @@ Inherits  ListModifyItemBaseViewModel 'ApplicationLineViewModel
                 If Me.Attached Then
                     Me.ParentCollection.Modified = True
                 Else
-                    DirectCast(Me, CommonViewModel).Modified = True
+                    Me.Modified = True
                 End If
             End If
         End Set

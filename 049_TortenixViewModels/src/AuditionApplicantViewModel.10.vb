@@ -139,7 +139,7 @@ Partial Public Class AuditionApplicantViewModel
         If Attached Then
           ParentCollection.Modified = True
         Else
-          DirectCast(Me, CommonViewModel).Modified = True
+          Me.Modified = True
         End If
       End If
     End Set

@@ -607,7 +607,7 @@ Partial Public Class AuditionApplicantViewModel
                 If Me.Attached Then
                     Me.ParentCollection.Modified = True
                 Else
-                    DirectCast(Me, CommonViewModel).Modified = True
+                    Me.Modified = True
                 End If
             End If
         End Set

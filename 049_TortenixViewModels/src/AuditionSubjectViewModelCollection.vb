@@ -29,7 +29,7 @@ Public Class AuditionSubjectViewModelCollection
     If ParentViewModel Is Nothing Then
       Me.ParentViewModel = ParentRecordCardViewModel
     Else
-      Me.ParentViewModel = ParentViewModel
+      Me.ParentViewModel = CType(ParentViewModel, IUpdateableViewModel)
     End If
 
     Me.IsDependancyViewModel = IsDependancyViewModel

@@ -227,7 +227,7 @@ Partial Public Class CardScheduleLineViewModel
                 If Attached Then
                     ParentCollection.Modified = True
                 Else
-                    DirectCast(Me, CommonViewModel).Modified = True
+                    Me.Modified = True
                 End If
             End If
         End Set
@@ -876,7 +876,7 @@ Partial Public Class CardScheduleLineViewModel
                 If Attached Then
                     ParentCollection.Modified = True
                 Else
-                    DirectCast(Me, CommonViewModel).Modified = True
+                    Me.Modified = True
                 End If
             End If
         End Set

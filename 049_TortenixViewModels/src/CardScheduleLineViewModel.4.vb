@@ -219,7 +219,7 @@ Partial Public Class CardScheduleLineViewModel
                 Else
                     ' The CType makes the assignment go to Modified as declared on
                     ' CommonViewModel.
-                    CType(Me, CommonViewModel).Modified = True
+                    Me.Modified = True
                 End If
 
             End If

@@ -84,7 +84,7 @@ Partial Class CardScheduleLineViewModel
                 If Me.Attached Then
                     ParentCollection.Modified = True
                 Else
-                    CType(Me, CommonViewModel).Modified = True
+                    Me.Modified = True
                 End If
             End If
         End Set

@@ -51,7 +51,7 @@ Partial Public Class CardScheduleLineViewModel
         If Me.Attached Then
           ParentCollection.Modified = True
         Else
-          DirectCast(Me, CommonViewModel).Modified = True
+          Me.Modified = True
         End If
       End If
     End Set

@@ -34,7 +34,7 @@ Public Class CardSchedule_SelectDuePaymentsViewModelCollection
         If ParentViewModel Is Nothing Then
             Me.ParentViewModel = ParentRecordCardViewModel
         Else
-            Me.ParentViewModel = ParentViewModel
+            Me.ParentViewModel = CType(ParentViewModel, IUpdateableViewModel)
         End If
         Me.ParentContainerViewModel = ParentContainerViewModel
     End Sub

@@ -939,7 +939,7 @@ Inherits ListModifyItemBaseViewModel
 
             ' ItemModelBase is set through the CommonViewModel type, so the cast is needed to
             ' reach it.
-            DirectCast(x, CommonViewModel).ItemModelBase = New CardTransactionModel
+            x.ItemModelBase = New CardTransactionModel
 
             Return x
         End Get

@@ -410,7 +410,7 @@ Public Class ContactTagViewModel
         If ViewModel Is Nothing Then
             Me.ParentViewModel = ParentRecordCardViewModel
         Else
-            Me.ParentViewModel = ViewModel
+            Me.ParentViewModel = CType(ViewModel, IUpdateableViewModel)
         End If
     End Sub
 

@@ -221,7 +221,7 @@ Partial Public Class DLInvoiceLineViewModel
                 If Attached Then
                     ParentCollection.Modified = True
                 Else
-                    CType(Me, CommonViewModel).Modified = True
+                    Me.Modified = True
                 End If
             End If
         End Set

@@ -910,7 +910,7 @@ Partial Public Class DLReceiptViewModel
                 If Attached Then
                     ParentCollection.Modified = True
                 Else
-                    DirectCast(Me, CommonViewModel).Modified = True
+                    Me.Modified = True
                 End If
             End If
         End Set

@@ -56,6 +56,30 @@ Partial Public Class DLReceiptViewModel
     End Property
 #End Region
 
+#Region "Constructors"
+    Public Sub New()
+    End Sub
+
+    ''' <summary>
+    ''' Initialisation used when creating from the collection: a new receipt passes no model and
+    ''' makes one with CreateInstance.
+    ''' </summary>
+    Public Sub New(ParentCollection As DLReceiptViewModelCollection, Attach As Boolean, Optional ItemModel As IBaseModel = Nothing, Optional LKViewModel As ILKBaseViewModel = Nothing)
+        Me.ParentCollection = ParentCollection
+        If ItemModel IsNot Nothing Then Me.ItemModel = ItemModel
+        Me.LKViewModel = LKViewModel
+        Me.Attached = Attach
+        If Attach Then ParentCollection.vmList.Add(Me)
+        If ParentCollection IsNot Nothing Then ParentCollection.CurrentListViewModel = Me
+    End Sub
+
+    Public ReadOnly Property LKDLReceiptViewModel As LKDLReceiptViewModel
+        Get
+            Return LKViewModel
+        End Get
+    End Property
+#End Region
+
 
 #Region " Property: TransID as GUID"
     <VSEditor("tblDLReceipt", "TransID")>
@@ -883,6 +907,108 @@ Partial Public Class DLReceiptViewModel
             End If
             Return ret
         End Get
+    End Property
+
+#End Region
+
+#Region " Property: CardTransaction as Guid?"
+    <VSEditor("tblDLReceipt", "CardTransaction")>
+    Public Property CardTransaction As Guid?
+        Get
+            If Bootstrapper.isDesignMode Then
+                Return Nothing
+            End If
+            If Not ItemModel Is Nothing Then
+                Return ItemModel.CardTransaction
+            End If
+            If Not LKDLReceiptViewModel Is Nothing Then
+                Return LKDLReceiptViewModel.GetValue(Of Guid?)(LKDLReceiptViewModel.Indexes.CardTransaction)
+            End If
+            Return Nothing
+        End Get
+        Set(value As Guid?)
+            'Store the old value
+            Dim oldvalue As Guid? = ItemModel.CardTransaction
+            'Change the property value (Return value indicates whether the value has changed)
+            Dim changed As Boolean = MyBase.ChangePropertyValue(ItemModel.CardTransaction, value, "CardTransaction")
+            If changed Then
+                RaisePropertyChanged("CardTransaction")
+            End If
+            ItemModel.MarkAsModified()
+            If Attached Then
+                ParentCollection.Modified = True
+            End If
+            Modified = True
+            PropertyModified("CardTransaction", oldvalue)
+        End Set
+    End Property
+
+#End Region
+
+#Region " Property: PaySlipNo as String"
+    <VSEditor("tblDLReceipt", "PaySlipNo")>
+    Public Property PaySlipNo As String
+        Get
+            If Bootstrapper.isDesignMode Then
+                Return Nothing
+            End If
+            If Not ItemModel Is Nothing Then
+                Return ItemModel.PaySlipNo
+            End If
+            If Not LKDLReceiptViewModel Is Nothing Then
+                Return LKDLReceiptViewModel.GetValue(Of String)(LKDLReceiptViewModel.Indexes.PaySlipNo)
+            End If
+            Return Nothing
+        End Get
+        Set(value As String)
+            'Store the old value
+            Dim oldvalue As String = ItemModel.PaySlipNo
+            'Change the property value (Return value indicates whether the value has changed)
+            Dim changed As Boolean = MyBase.ChangePropertyValue(ItemModel.PaySlipNo, value, "PaySlipNo")
+            If changed Then
+                RaisePropertyChanged("PaySlipNo")
+            End If
+            ItemModel.MarkAsModified()
+            If Attached Then
+                ParentCollection.Modified = True
+            End If
+            Modified = True
+            PropertyModified("PaySlipNo", oldvalue)
+        End Set
+    End Property
+
+#End Region
+
+#Region " Property: PaySlipDate as Date?"
+    <VSEditor("tblDLReceipt", "PaySlipDate")>
+    Public Property PaySlipDate As Date?
+        Get
+            If Bootstrapper.isDesignMode Then
+                Return Nothing
+            End If
+            If Not ItemModel Is Nothing Then
+                Return ItemModel.PaySlipDate
+            End If
+            If Not LKDLReceiptViewModel Is Nothing Then
+                Return LKDLReceiptViewModel.GetValue(Of Date?)(LKDLReceiptViewModel.Indexes.PaySlipDate)
+            End If
+            Return Nothing
+        End Get
+        Set(value As Date?)
+            'Store the old value
+            Dim oldvalue As Date? = ItemModel.PaySlipDate
+            'Change the property value (Return value indicates whether the value has changed)
+            Dim changed As Boolean = MyBase.ChangePropertyValue(ItemModel.PaySlipDate, value, "PaySlipDate")
+            If changed Then
+                RaisePropertyChanged("PaySlipDate")
+            End If
+            ItemModel.MarkAsModified()
+            If Attached Then
+                ParentCollection.Modified = True
+            End If
+            Modified = True
+            PropertyModified("PaySlipDate", oldvalue)
+        End Set
     End Property
 
 #End Region

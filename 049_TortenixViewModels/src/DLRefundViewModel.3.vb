@@ -726,7 +726,7 @@ Partial Public Class DLRefundViewModel
                 If Attached Then
                     ParentCollection.Modified = True
                 Else
-                    DirectCast(Me, CommonViewModel).Modified = True
+                    Me.Modified = True
                 End If
             End If
         End Set

@@ -531,7 +531,7 @@ Partial Public Class DLRefundViewModel
                 If Me.Attached Then
                     Me.ParentCollection.Modified = True
                 Else
-                    CType(Me, Tortenix.Core.ViewModels.CommonViewModel).Modified = True
+                    Me.Modified = True
                 End If
             End If
         End Set

@@ -316,7 +316,7 @@ Partial Public Class DLRefundViewModel
                 If Me.Attached Then
                     ParentCollection.Modified = True
                 Else
-                    CType(Me, Tortenix.Core.ViewModels.CommonViewModel).Modified = True
+                    Me.Modified = True
                 End If
             End If
         End Set
@@ -791,7 +791,7 @@ Partial Public Class DLRefundViewModel
             ' CommonViewModel base type.
             Dim designViewModel As New DLRefundViewModel(New DLRefundViewModelCollection(), True, CType(Nothing, IBaseModel), CType(Nothing, ILKBaseViewModel))
             Dim designModel As New DLRefundModel()
-            CType(designViewModel, Tortenix.Core.ViewModels.CommonViewModel).ItemModelBase = designModel
+            designViewModel.ItemModelBase = designModel
             Return designViewModel
         End Get
     End Property

@@ -80,7 +80,7 @@ Partial Public Class DiaryViewModel
                 If Me.Attached Then
                     Me.ParentCollection.Modified = True
                 Else
-                    CType(Me, CommonViewModel).Modified = True
+                    Me.Modified = True
                 End If
             End If
         End Set
@@ -268,7 +268,7 @@ Partial Public Class DiaryViewModel
                 If Me.Attached Then
                     Me.ParentCollection.Modified = True
                 Else
-                    CType(Me, CommonViewModel).Modified = True
+                    Me.Modified = True
                 End If
             End If
         End Set

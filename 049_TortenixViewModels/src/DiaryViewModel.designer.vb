@@ -29,7 +29,7 @@ Partial Public Class DiaryViewModel
         LoadLinkedTables()
         AfterGetItem()
         RaisePropertyChanged("")
-        DirectCast(Me, CommonViewModel).Modified = False
+        Me.Modified = False
       End If
     End If
 
@@ -50,7 +50,7 @@ Partial Public Class DiaryViewModel
         Reply = Await AfterUpdateUserCode()
 
         If Reply.Success Then
-          DirectCast(Me, CommonViewModel).Modified = False
+          Me.Modified = False
           Await UpdateLKData(DiaryProxy)
         End If
       End If

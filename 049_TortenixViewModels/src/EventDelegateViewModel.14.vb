@@ -740,7 +740,7 @@ Partial Public Class EventDelegateViewModel
                 If Attached = True Then
                     ParentCollection.Modified = True
                 Else
-                    DirectCast(Me, CommonViewModel).Modified = True
+                    Me.Modified = True
                 End If
 
             End If

@@ -151,7 +151,7 @@ Partial Public Class EventDelegateViewModel
         If Me.Attached Then
           ParentCollection.Modified = True
         Else
-          DirectCast(Me, CommonViewModel).Modified = True
+          Me.Modified = True
         End If
       End If
     End Set

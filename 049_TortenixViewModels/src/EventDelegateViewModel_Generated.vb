@@ -665,7 +665,7 @@ Partial Public Class EventDelegateViewModel
         If Me.Attached = True Then
           ParentCollection.Modified = True
         Else
-          CType(Me, CommonViewModel).Modified = True
+          Me.Modified = True
         End If
       End If
     End Set
@@ -831,7 +831,7 @@ Partial Public Class EventDelegateViewModel
         If Me.Attached = True Then
           ParentCollection.Modified = True
         Else
-          CType(Me, CommonViewModel).Modified = True
+          Me.Modified = True
         End If
       End If
     End Set

@@ -632,7 +632,7 @@ Partial Public Class EventPaymentViewModel
                 If Me.Attached Then
                     Me.ParentCollection.Modified = True
                 Else
-                    DirectCast(Me, CommonViewModel).Modified = True
+                    Me.Modified = True
                 End If
 
             End If

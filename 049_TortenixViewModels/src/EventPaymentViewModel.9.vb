@@ -548,7 +548,7 @@ Partial Public Class EventPaymentViewModel
                 If Me.Attached Then
                     ParentCollection.Modified = True
                 Else
-                    DirectCast(Me, CommonViewModel).Modified = True
+                    Me.Modified = True
                 End If
             End If
         End Set

@@ -341,7 +341,7 @@ Partial Public Class ExamSessionApplicantViewModel
 					If Me.Attached Then
 						ParentCollection.Modified = True
 					Else
-						DirectCast(Me, CommonViewModel).Modified = True
+						Me.Modified = True
 					End If
 				End If
 			End Set

@@ -348,7 +348,7 @@ Partial Public Class ExamSessionApplicantViewModel
                 If Me.Attached Then
                     Me.ParentCollection.Modified = True
                 Else
-                    CType(Me, CommonViewModel).Modified = True
+                    Me.Modified = True
                 End If
             End If
         End Set
@@ -502,7 +502,7 @@ Partial Public Class ExamSessionApplicantViewModel
                 If Me.Attached Then
                     Me.ParentCollection.Modified = True
                 Else
-                    CType(Me, CommonViewModel).Modified = True
+                    Me.Modified = True
                 End If
             End If
         End Set
@@ -648,7 +648,7 @@ Partial Public Class ExamSessionApplicantViewModel
                 If Me.Attached Then
                     Me.ParentCollection.Modified = True
                 Else
-                    CType(Me, CommonViewModel).Modified = True
+                    Me.Modified = True
                 End If
             End If
         End Set

@@ -871,7 +871,7 @@ Partial Public Class GroupMemberViewModel
                 If Me.Attached Then
                     Me.ParentCollection.Modified = True
                 Else
-                    DirectCast(Me, CommonViewModel).Modified = True
+                    Me.Modified = True
                 End If
             End If
         End Set

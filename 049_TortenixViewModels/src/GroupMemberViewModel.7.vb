@@ -500,7 +500,7 @@ Partial Public Class GroupMemberViewModel
         If Me.Attached Then
           ParentCollection.Modified = True
         Else
-          CType(Me, CommonViewModel).Modified = True
+          Me.Modified = True
         End If
       End If
     End Set
@@ -643,7 +643,7 @@ Partial Public Class GroupMemberViewModel
         If Me.Attached Then
           ParentCollection.Modified = True
         Else
-          CType(Me, CommonViewModel).Modified = True
+          Me.Modified = True
         End If
       End If
     End Set

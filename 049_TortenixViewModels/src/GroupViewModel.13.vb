@@ -4,7 +4,7 @@ Imports Tortenix.DataProxy
 Imports Tortenix.Models
 
 Partial Public Class GroupViewModel
-    Inherits RecordCardBaseViewModel(Of Tortenix.Xperios.Models.GroupModel)
+    Inherits RecordCardBaseViewModel(Of Models.GroupModel)
 
 
 #Region "  View Actions  "

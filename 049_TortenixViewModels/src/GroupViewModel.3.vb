@@ -8,7 +8,7 @@ Imports Zendevio.Models
 Imports Zendevio.ViewModels
 
 Partial Public Class GroupViewModel
-    Inherits RecordCardBaseViewModel(Of Tortenix.Xperios.Models.GroupModel)
+    Inherits RecordCardBaseViewModel(Of Models.GroupModel)
 
     ''' <summary>
     ''' AgeTo is a Byte, so it holds 0 to 255. The getter falls back in order: fixed design-time

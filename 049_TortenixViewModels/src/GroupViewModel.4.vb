@@ -16,7 +16,7 @@ Imports Tortenix.Core
 Imports Tortenix.Core.ViewModels
 
 Partial Public Class GroupViewModel
-    Inherits RecordCardBaseViewModel(Of Tortenix.Xperios.Models.GroupModel)
+    Inherits RecordCardBaseViewModel(Of Tortenix.Models.GroupModel)
 
 #Region " Subviews "
 #End Region
@@ -47,92 +47,103 @@ Partial Public Class GroupViewModel
 #Region " CodeGen: LKs Filtered by Time "
     Public ReadOnly Property AvailableVATCodeLK As List(Of LKVATCodeViewModel)
         Get
-            ' An item is offered when ReferenceDate falls between AvailableFrom and
-            ' AvailableTo, with both ends inclusive, and a missing AvailableTo means the item
-            ' has no end. An item whose AvailableTo equals ReferenceDate is still listed, but
-            ' one whose AvailableFrom is the day after is not. An unloaded VATCodeLK gives
+            ' An item is offered while it is not archived. An unloaded VATCodeLK gives
             ' Nothing rather than an empty list, and each read builds a new list. The other
             ' Available properties below follow the same rule.
-            Return If(VATCodeLK Is Nothing, Nothing, VATCodeLK.Where(Function(a) a.AvailableFrom <= ReferenceDate AndAlso (a.AvailableTo Is Nothing OrElse a.AvailableTo >= ReferenceDate)).ToList)
+            Return If(VATCodeLK Is Nothing, Nothing, VATCodeLK.Where(Function(a) a.Archive = False).ToList)
         End Get
     End Property ' VATCodeAvailableLK
     ' --------------------------------------------------------------------------------------------------------
 
     Public ReadOnly Property AvailableTeacherLK As List(Of LKTeacherViewModel)
         Get
-            Return If(TeacherLK Is Nothing, Nothing, TeacherLK.Where(Function(a) a.AvailableFrom <= ReferenceDate AndAlso (a.AvailableTo Is Nothing OrElse a.AvailableTo >= ReferenceDate)).ToList)
+            Return If(TeacherLK Is Nothing, Nothing, TeacherLK.Where(Function(a) a.Archive = False).ToList)
         End Get
     End Property ' TeacherAvailableLK
     ' --------------------------------------------------------------------------------------------------------
 
     Public ReadOnly Property AvailableDepartmentLK As List(Of LKDepartmentViewModel)
         Get
-            Return If(DepartmentLK Is Nothing, Nothing, DepartmentLK.Where(Function(a) a.AvailableFrom <= ReferenceDate AndAlso (a.AvailableTo Is Nothing OrElse a.AvailableTo >= ReferenceDate)).ToList)
+            Return If(DepartmentLK Is Nothing, Nothing, DepartmentLK.Where(Function(a) a.Archive = False).ToList)
         End Get
     End Property ' DepartmentAvailableLK
     ' --------------------------------------------------------------------------------------------------------
 
     Public ReadOnly Property AvailableLedgerCodeLK As List(Of LKLedgerCodeViewModel)
         Get
-            Return If(LedgerCodeLK Is Nothing, Nothing, LedgerCodeLK.Where(Function(a) a.AvailableFrom <= ReferenceDate AndAlso (a.AvailableTo Is Nothing OrElse a.AvailableTo >= ReferenceDate)).ToList)
+            Return If(LedgerCodeLK Is Nothing, Nothing, LedgerCodeLK.Where(Function(a) a.Archive = False).ToList)
         End Get
     End Property ' LedgerCodeAvailableLK
     ' --------------------------------------------------------------------------------------------------------
 
     Public ReadOnly Property AvailableCentreLK As List(Of LKCentreViewModel)
         Get
-            Return If(CentreLK Is Nothing, Nothing, CentreLK.Where(Function(a) a.AvailableFrom <= ReferenceDate AndAlso (a.AvailableTo Is Nothing OrElse a.AvailableTo >= ReferenceDate)).ToList)
+            Return If(CentreLK Is Nothing, Nothing, CentreLK.Where(Function(a) a.Archive = False).ToList)
         End Get
     End Property ' CentreAvailableLK
     ' --------------------------------------------------------------------------------------------------------
 
     Public ReadOnly Property AvailableServiceTypeLK As List(Of LKServiceTypeViewModel)
         Get
-            Return If(ServiceTypeLK Is Nothing, Nothing, ServiceTypeLK.Where(Function(a) a.AvailableFrom <= ReferenceDate AndAlso (a.AvailableTo Is Nothing OrElse a.AvailableTo >= ReferenceDate)).ToList)
+            Return If(ServiceTypeLK Is Nothing, Nothing, ServiceTypeLK.Where(Function(a) a.Archive = False).ToList)
         End Get
     End Property ' ServiceTypeAvailableLK
     ' --------------------------------------------------------------------------------------------------------
 
     Public ReadOnly Property AvailableActivitySectionLK As List(Of LKActivitySectionViewModel)
         Get
-            Return If(ActivitySectionLK Is Nothing, Nothing, ActivitySectionLK.Where(Function(a) a.AvailableFrom <= ReferenceDate AndAlso (a.AvailableTo Is Nothing OrElse a.AvailableTo >= ReferenceDate)).ToList)
+            Return If(ActivitySectionLK Is Nothing, Nothing, ActivitySectionLK.Where(Function(a) a.Archive = False).ToList)
         End Get
     End Property ' ActivitySectionAvailableLK
     ' --------------------------------------------------------------------------------------------------------
 
     Public ReadOnly Property AvailableActivityLevelLK As List(Of LKActivityLevelViewModel)
         Get
-            Return If(ActivityLevelLK Is Nothing, Nothing, ActivityLevelLK.Where(Function(a) a.AvailableFrom <= ReferenceDate AndAlso (a.AvailableTo Is Nothing OrElse a.AvailableTo >= ReferenceDate)).ToList)
+            Return If(ActivityLevelLK Is Nothing, Nothing, ActivityLevelLK.Where(Function(a) a.Archive = False).ToList)
         End Get
     End Property ' ActivityLevelAvailableLK
     ' --------------------------------------------------------------------------------------------------------
 
     Public ReadOnly Property AvailableSubjectLK As List(Of LKSubjectViewModel)
         Get
-            Return If(SubjectLK Is Nothing, Nothing, SubjectLK.Where(Function(a) a.AvailableFrom <= ReferenceDate AndAlso (a.AvailableTo Is Nothing OrElse a.AvailableTo >= ReferenceDate)).ToList)
+            Return If(SubjectLK Is Nothing, Nothing, SubjectLK.Where(Function(a) a.Archive = False).ToList)
         End Get
     End Property ' SubjectAvailableLK
     ' --------------------------------------------------------------------------------------------------------
 
     Public ReadOnly Property AvailableLeaveReasonLK As List(Of LKLeaveReasonViewModel)
         Get
-            Return If(LeaveReasonLK Is Nothing, Nothing, LeaveReasonLK.Where(Function(a) a.AvailableFrom <= ReferenceDate AndAlso (a.AvailableTo Is Nothing OrElse a.AvailableTo >= ReferenceDate)).ToList)
+            Return If(LeaveReasonLK Is Nothing, Nothing, LeaveReasonLK.Where(Function(a) a.Archive = False).ToList)
         End Get
     End Property ' LeaveReasonAvailableLK
     ' --------------------------------------------------------------------------------------------------------
 
     Public ReadOnly Property AvailableRemissionLK As List(Of LKRemissionViewModel)
         Get
-            Return If(RemissionLK Is Nothing, Nothing, RemissionLK.Where(Function(a) a.AvailableFrom <= ReferenceDate AndAlso (a.AvailableTo Is Nothing OrElse a.AvailableTo >= ReferenceDate)).ToList)
+            Return If(RemissionLK Is Nothing, Nothing, RemissionLK.Where(Function(a) a.Archive = False).ToList)
         End Get
     End Property ' RemissionAvailableLK
     ' --------------------------------------------------------------------------------------------------------
 
     Public ReadOnly Property AvailableBursaryLK As List(Of LKBursaryViewModel)
         Get
-            Return If(BursaryLK Is Nothing, Nothing, BursaryLK.Where(Function(a) a.AvailableFrom <= ReferenceDate AndAlso (a.AvailableTo Is Nothing OrElse a.AvailableTo >= ReferenceDate)).ToList)
+            Return If(BursaryLK Is Nothing, Nothing, BursaryLK.Where(Function(a) a.Archive = False).ToList)
         End Get
     End Property ' BursaryAvailableLK
+    ' --------------------------------------------------------------------------------------------------------
+
+    Public ReadOnly Property AvailableGenreLK As List(Of LKGenreViewModel)
+        Get
+            Return If(GenreLK Is Nothing, Nothing, GenreLK.Where(Function(a) a.Archive = False).ToList)
+        End Get
+    End Property ' GenreAvailableLK
+    ' --------------------------------------------------------------------------------------------------------
+
+    Public ReadOnly Property AvailableActivityRateLK As List(Of LKActivityRateViewModel)
+        Get
+            Return If(ActivityRateLK Is Nothing, Nothing, ActivityRateLK.Where(Function(a) a.Archive = False).ToList)
+        End Get
+    End Property ' ActivityRateAvailableLK
 #End Region
 
 #End Region

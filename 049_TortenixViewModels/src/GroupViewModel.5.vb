@@ -3,7 +3,7 @@ Imports Tortenix.Core.ViewModels
 Imports Tortenix.Core.ViewModels.TortenixCoreEnums
 
 Partial Public Class GroupViewModel
-    Inherits RecordCardBaseViewModel(Of Tortenix.Xperios.Models.GroupModel)
+    Inherits RecordCardBaseViewModel(Of Models.GroupModel)
 
 #Region "Enumerations"
 

@@ -3,7 +3,7 @@ Imports Tortenix.Core.ViewModels
 Imports Zendevio.ViewModels
 
 Partial Public Class GroupViewModel
-    Inherits RecordCardBaseViewModel(Of Tortenix.Xperios.Models.GroupModel)
+    Inherits RecordCardBaseViewModel(Of Tortenix.Models.GroupModel)
 
 #Region " Ensemble Designer Part "
 

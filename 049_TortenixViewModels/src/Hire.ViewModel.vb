@@ -805,7 +805,7 @@ Partial Public Class HireViewModel
                 If Me.Attached Then
                     ParentCollection.Modified = True
                 Else
-                    CType(Me, Tortenix.Core.ViewModels.CommonViewModel).Modified = True
+                    Me.Modified = True
                 End If
             End If
         End Set

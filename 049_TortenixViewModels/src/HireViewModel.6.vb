@@ -441,7 +441,7 @@ Partial Public Class HireViewModel
         If Attached Then
           ParentCollection.Modified = True
         Else
-          DirectCast(Me, CommonViewModel).Modified = True
+          Me.Modified = True
         End If
       End If
     End Set

@@ -273,7 +273,7 @@ Partial Public Class IssueAreaViewModel
         If ViewModel Is Nothing Then
             Me.ParentViewModel = ParentRecordCardViewModel
         Else
-            Me.ParentViewModel = ViewModel
+            Me.ParentViewModel = CType(ViewModel, IUpdateableViewModel)
         End If
 
     End Sub

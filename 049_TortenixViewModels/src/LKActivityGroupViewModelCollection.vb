@@ -7,7 +7,7 @@ Imports Zendevio.ViewModels
 ''' EnsembleViewModel.LookupTakeNo items.
 ''' </summary>
 Public Class LKActivityGroupViewModelCollection
-	Inherits Tortenix.Core.ViewModels.LKBaseViewModelCollection
+	Inherits LKBaseViewModelCollection
 	Implements Tortenix.Core.ViewModels.ILKBaseViewModelCollection
 
 	Private m_vmLK As System.Collections.ObjectModel.ObservableCollection(Of LKActivityGroupViewModel)

@@ -29,6 +29,24 @@ Public Class LKDLReceiptViewModel
    ''' </summary>
    Public Property LKDLReceiptModel As LKDLReceiptModel Implements ILKDLReceiptViewModel.LKDLReceiptModel
 
+   ''' <summary>
+   ''' The names of the row's fields, as DLReceiptViewModel reads them through GetValue.
+   ''' </summary>
+   Public Class Indexes
+      Public Const ID As String = "ID"
+      Public Const TransNo As String = "TransNo"
+      Public Const TransDate As String = "TransDate"
+      Public Const TransValue As String = "TransValue"
+      Public Const ReceiptType As String = "ReceiptType"
+      Public Const Narrative As String = "Narrative"
+      Public Const ChequeNo As String = "ChequeNo"
+      Public Const Debtor As String = "Debtor"
+      Public Const InvoiceTransID As String = "InvoiceTransID"
+      Public Const CardTransaction As String = "CardTransaction"
+      Public Const PaySlipNo As String = "PaySlipNo"
+      Public Const PaySlipDate As String = "PaySlipDate"
+   End Class
+
    'Declarations for TransID
 
    Public ReadOnly Property TransID_Label As String

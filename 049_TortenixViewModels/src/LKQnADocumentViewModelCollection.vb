@@ -4,7 +4,7 @@ Imports Tortenix.DataProxy
 Imports Tortenix.Core.ViewModels
 
 Public Class LKQnADocumentViewModelCollection
-    Inherits Core.ViewModels.LKBaseViewModelCollection
+    Inherits LKBaseViewModelCollection
 
     ''' <summary>
     ''' A list from GetFilteredLKList takes precedence; otherwise LKFilter is a case-insensitive

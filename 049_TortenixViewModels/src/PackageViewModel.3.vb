@@ -218,7 +218,7 @@ Partial Public Class PackageViewModel
 				If Me.Attached Then
 					ParentCollection.Modified = True
 				Else
-					CType(Me, CommonViewModel).Modified = True
+					Me.Modified = True
 				End If
 			End If
 		End Set

@@ -1280,7 +1280,7 @@ Public Class ParameterPortalViewModel
 		If ViewModel Is Nothing Then
 			Me.ParentViewModel = ParentRecordCardViewModel
 		Else
-			Me.ParentViewModel = ViewModel
+			Me.ParentViewModel = CType(ViewModel, IUpdateableViewModel)
 		End If
 	End Sub
 #End Region

@@ -36,7 +36,7 @@ Public Class Prospectus_SelectItemsBySchoolViewModelCollection
       ' When no separate parent is given, the record card serves as the parent view model.
       Me.ParentViewModel = ParentRecordCardViewModel
     Else
-      Me.ParentViewModel = ParentViewModel
+      Me.ParentViewModel = CType(ParentViewModel, IUpdateableViewModel)
     End If
     Me.ParentContainerViewModel = ParentContainerViewModel
 

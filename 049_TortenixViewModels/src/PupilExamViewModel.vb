@@ -852,4 +852,11 @@ Partial Public Class PupilExamViewModel
     End Get
   End Property
 
+    ''' <summary>
+    ''' Stops a debug build when Condition holds, with Message; a release build goes on.
+    ''' </summary>
+    Private Sub AssertOnlyIf(Condition As Boolean, Message As String)
+        Debug.Assert(Not Condition, Message)
+    End Sub
+
 End Class

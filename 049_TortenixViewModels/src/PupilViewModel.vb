@@ -54,7 +54,7 @@ Partial Public Class PupilViewModel
   <VSEditor("tblPupil", "PupilID")>
   Public Property PupilID As Guid
     Get
-      If DesignMode Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
+      If IsDesignMode Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
       If ItemModel IsNot Nothing Then Return ItemModel.PupilID
       ' The lookup row stores this key under "ID", not "PupilID".
       If LKPupilViewModel IsNot Nothing Then Return LKPupilViewModel.GetValue(Of Guid)("ID")
@@ -127,7 +127,7 @@ Partial Public Class PupilViewModel
   <VSEditor("tblPupil", "PupilNo")>
   Public Property PupilNo As Int32
     Get
-      If DesignMode Then Return 1
+      If IsDesignMode Then Return 1
       If ItemModel IsNot Nothing Then Return ItemModel.PupilNo
       If LKPupilViewModel IsNot Nothing Then Return LKPupilViewModel.GetValue(Of Int32)("PupilNo")
       ' With no model and no lookup row this returns 0.
@@ -188,7 +188,7 @@ Partial Public Class PupilViewModel
   <VSEditor("tblPupil", "DietaryNeeds", MaxLength:=10000)>
   Public Property DietaryNeeds As String
     Get
-      If DesignMode Then Return "(DietaryNeeds Value)"
+      If IsDesignMode Then Return "(DietaryNeeds Value)"
       If ItemModel IsNot Nothing Then
         ' Load the text on first read only. A record in the Added state has nothing stored yet,
         ' and the _Reading check stops a second load from starting while one is already running.
@@ -259,7 +259,7 @@ Partial Public Class PupilViewModel
   <VSEditor("tblPupil", "MedicalNotes", MaxLength:=10000)>
   Public Property MedicalNotes As String
     Get
-      If DesignMode Then Return "(MedicalNotes Value)"
+      If IsDesignMode Then Return "(MedicalNotes Value)"
       If ItemModel IsNot Nothing Then
         ' Same lazy load as DietaryNeeds. A new (Added) record skips it, and a read already in
         ' progress is not started again.
@@ -337,7 +337,7 @@ Partial Public Class PupilViewModel
   <VSEditor("tblPupil", "MedicalInformationXML", MaxLength:=10000)>
   Public Property MedicalInformationXML As String
     Get
-      If DesignMode Then Return "(MedicalInformationXML Value)"
+      If IsDesignMode Then Return "(MedicalInformationXML Value)"
       If ItemModel IsNot Nothing Then
         ' Same lazy load as DietaryNeeds. Reading MedicalInformationXML_Formatted also passes
         ' through here, so formatting can trigger the load.
@@ -409,7 +409,7 @@ Partial Public Class PupilViewModel
   <VSEditor("tblPupil", "UPID", MaxLength:=50)>
   Public Property UPID As String
     Get
-      If DesignMode Then Return "(UPID Value)"
+      If IsDesignMode Then Return "(UPID Value)"
       ' UPID is not lazy loaded, unlike the long text fields, and comes straight from the model.
       If ItemModel IsNot Nothing Then Return ItemModel.UPID
       If LKPupilViewModel IsNot Nothing Then Return LKPupilViewModel.GetValue(Of String)("UPID")
@@ -473,7 +473,7 @@ Partial Public Class PupilViewModel
   Public Property FreeSchoolMeals As Boolean
     Get
       ' Nothing for Boolean is False, so the designer shows the box unticked.
-      If DesignMode Then Return Nothing
+      If IsDesignMode Then Return Nothing
       If ItemModel IsNot Nothing Then Return ItemModel.FreeSchoolMeals
       If LKPupilViewModel IsNot Nothing Then Return LKPupilViewModel.GetValue(Of Boolean)("FreeSchoolMeals")
       ' With no source the flag reads as False, the same as an explicit "no".
@@ -533,7 +533,7 @@ Partial Public Class PupilViewModel
   <VSEditor("tblPupil", "SEN", MaxLength:=4)>
   Public Property SEN As String
     Get
-      If DesignMode Then Return "(SEN Value)"
+      If IsDesignMode Then Return "(SEN Value)"
       If ItemModel IsNot Nothing Then Return ItemModel.SEN
       If LKPupilViewModel IsNot Nothing Then Return LKPupilViewModel.GetValue(Of String)("SEN")
       Return Nothing
@@ -594,7 +594,7 @@ Partial Public Class PupilViewModel
   <VSEditor("tblPupil", "LookedAfterChild")>
   Public Property LookedAfterChild As Boolean
     Get
-      If DesignMode Then Return Nothing
+      If IsDesignMode Then Return Nothing
       If ItemModel IsNot Nothing Then Return ItemModel.LookedAfterChild
       If LKPupilViewModel IsNot Nothing Then Return LKPupilViewModel.GetValue(Of Boolean)("LookedAfterChild")
       Return Nothing
@@ -653,7 +653,7 @@ Partial Public Class PupilViewModel
   <VSEditor("tblPupil", "Adult")>
   Public Property Adult As Boolean
     Get
-      If DesignMode Then Return Nothing
+      If IsDesignMode Then Return Nothing
       If ItemModel IsNot Nothing Then Return ItemModel.Adult
       If LKPupilViewModel IsNot Nothing Then Return LKPupilViewModel.GetValue(Of Boolean)("Adult")
       Return Nothing

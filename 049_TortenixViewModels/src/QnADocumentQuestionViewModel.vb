@@ -302,7 +302,7 @@ Public Class QnADocumentQuestionViewModel
     Shared ReadOnly Property QnADocumentQuestionViewModel_DesignMode As QnADocumentQuestionViewModel
         Get
             Dim vm As New QnADocumentQuestionViewModel(New QnADocumentQuestionViewModelCollection, True)
-            DirectCast(vm, CommonViewModel).ItemModelBase = New QnADocumentQuestionModel
+            vm.ItemModelBase = New QnADocumentQuestionModel
             Return vm
         End Get
     End Property

@@ -485,67 +485,67 @@ Partial Public Class SchoolViewModel
     ''' </summary>
     ReadOnly Property AvailableAreaLK As List(Of LKAreaViewModel)
         Get
-            If AreaLK IsNot Nothing Then Return AreaLK.Where(Function(vm) vm.IsInactive = False).ToList Else Return Nothing
+            If AreaLK IsNot Nothing Then Return AreaLK.Where(Function(vm) vm.Archive = False).ToList Else Return Nothing
         End Get
     End Property
     Property SchoolTypeLK As List(Of LKSchoolTypeViewModel)
     ReadOnly Property AvailableSchoolTypeLK As List(Of LKSchoolTypeViewModel)
         Get
-            If SchoolTypeLK IsNot Nothing Then Return SchoolTypeLK.Where(Function(vm) vm.IsInactive = False).ToList Else Return Nothing
+            If SchoolTypeLK IsNot Nothing Then Return SchoolTypeLK.Where(Function(vm) vm.Archive = False).ToList Else Return Nothing
         End Get
     End Property
     Property LocalAuthorityLK As List(Of LKLocalAuthorityViewModel)
     ReadOnly Property AvailableLocalAuthorityLK As List(Of LKLocalAuthorityViewModel)
         Get
-            If LocalAuthorityLK IsNot Nothing Then Return LocalAuthorityLK.Where(Function(vm) vm.IsInactive = False).ToList Else Return Nothing
+            If LocalAuthorityLK IsNot Nothing Then Return LocalAuthorityLK.Where(Function(vm) vm.Archive = False).ToList Else Return Nothing
         End Get
     End Property
     Property WardLK As List(Of LKWardViewModel)
     ReadOnly Property AvailableWardLK As List(Of LKWardViewModel)
         Get
-            If WardLK IsNot Nothing Then Return WardLK.Where(Function(vm) vm.IsInactive = False).ToList Else Return Nothing
+            If WardLK IsNot Nothing Then Return WardLK.Where(Function(vm) vm.Archive = False).ToList Else Return Nothing
         End Get
     End Property
     Property SchoolCategoryLK As List(Of LKSchoolCategoryViewModel)
     ReadOnly Property AvailableSchoolCategoryLK As List(Of LKSchoolCategoryViewModel)
         Get
-            If SchoolCategoryLK IsNot Nothing Then Return SchoolCategoryLK.Where(Function(vm) vm.IsInactive = False).ToList Else Return Nothing
+            If SchoolCategoryLK IsNot Nothing Then Return SchoolCategoryLK.Where(Function(vm) vm.Archive = False).ToList Else Return Nothing
         End Get
     End Property
     Property JobRoleLK As List(Of LKJobRoleViewModel)
     ReadOnly Property AvailableJobRoleLK As List(Of LKJobRoleViewModel)
         Get
-            If JobRoleLK IsNot Nothing Then Return JobRoleLK.Where(Function(vm) vm.IsInactive = False).ToList Else Return Nothing
+            If JobRoleLK IsNot Nothing Then Return JobRoleLK.Where(Function(vm) vm.Archive = False).ToList Else Return Nothing
         End Get
     End Property
     Property PersonaLK As List(Of LKPersonaViewModel)
     ReadOnly Property AvailablePersonaLK As List(Of LKPersonaViewModel)
         Get
-            If PersonaLK IsNot Nothing Then Return PersonaLK.Where(Function(vm) vm.IsInactive = False).ToList Else Return Nothing
+            If PersonaLK IsNot Nothing Then Return PersonaLK.Where(Function(vm) vm.Archive = False).ToList Else Return Nothing
         End Get
     End Property
     Property AcademicYearLK As List(Of LKAcademicYearViewModel)
     ReadOnly Property AvailableAcademicYearLK As List(Of LKAcademicYearViewModel)
         Get
-            If AcademicYearLK IsNot Nothing Then Return AcademicYearLK.Where(Function(vm) vm.IsInactive = False).ToList Else Return Nothing
+            If AcademicYearLK IsNot Nothing Then Return AcademicYearLK.Where(Function(vm) vm.Archive = False).ToList Else Return Nothing
         End Get
     End Property
     Property TeacherLK As List(Of LKTeacherViewModel)
     ReadOnly Property AvailableTeacherLK As List(Of LKTeacherViewModel)
         Get
-            If TeacherLK IsNot Nothing Then Return TeacherLK.Where(Function(vm) vm.IsInactive = False).ToList Else Return Nothing
+            If TeacherLK IsNot Nothing Then Return TeacherLK.Where(Function(vm) vm.Archive = False).ToList Else Return Nothing
         End Get
     End Property
     Property ActivityLK As List(Of LKActivityViewModel)
     ReadOnly Property AvailableActivityLK As List(Of LKActivityViewModel)
         Get
-            If ActivityLK IsNot Nothing Then Return ActivityLK.Where(Function(vm) vm.IsInactive = False).ToList Else Return Nothing
+            If ActivityLK IsNot Nothing Then Return ActivityLK.Where(Function(vm) vm.Archive = False).ToList Else Return Nothing
         End Get
     End Property
     Property ServiceTypeLK As List(Of LKServiceTypeViewModel)
     ReadOnly Property AvailableServiceTypeLK As List(Of LKServiceTypeViewModel)
         Get
-            If ServiceTypeLK IsNot Nothing Then Return ServiceTypeLK.Where(Function(vm) vm.IsInactive = False).ToList Else Return Nothing
+            If ServiceTypeLK IsNot Nothing Then Return ServiceTypeLK.Where(Function(vm) vm.Archive = False).ToList Else Return Nothing
         End Get
     End Property
     Property SubjectLK As List(Of LKSubjectViewModel)

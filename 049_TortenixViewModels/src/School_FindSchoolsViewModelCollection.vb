@@ -28,7 +28,7 @@ Public Class School_FindSchoolsViewModelCollection
         If ParentViewModel Is Nothing Then
             Me.ParentViewModel = ParentRecordCardViewModel
         Else
-            Me.ParentViewModel = ParentViewModel
+            Me.ParentViewModel = CType(ParentViewModel, IUpdateableViewModel)
         End If
         Me.ParentContainerViewModel = ParentContainerViewModel
     End Sub

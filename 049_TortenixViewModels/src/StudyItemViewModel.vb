@@ -949,6 +949,11 @@ Partial Public Class StudyItemViewModel
 
 #Region "SaveMethods - overriden from Base because they have foreign keys"
     ''' <summary>
+    ''' The reply of the last save step, as Save leaves it.
+    ''' </summary>
+    Public Property ResultContext As ServerReplyContext
+
+    ''' <summary>
     ''' Overriden from Base because this viewmodel has foreign keys
     '''    updates any lookup viewmodels incase their labels have cahnged <R/>
     ''' Performs checks to ensure the Item is OK to save, then calls the Proxy passing the Model <R/>

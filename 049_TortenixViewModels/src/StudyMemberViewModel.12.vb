@@ -153,7 +153,7 @@ Partial Public Class StudyMemberViewModel
                 If Attached() = True Then
                     ParentCollection.Modified = True
                 Else
-                    CType(Me, Tortenix.Core.ViewModels.CommonViewModel).Modified = True
+                    Me.Modified = True
                 End If
             End If
         End Set
@@ -313,7 +313,7 @@ Partial Public Class StudyMemberViewModel
                 If Attached() = True Then
                     ParentCollection.Modified = True
                 Else
-                    CType(Me, Tortenix.Core.ViewModels.CommonViewModel).Modified = True
+                    Me.Modified = True
                 End If
             End If
         End Set
@@ -467,7 +467,7 @@ Partial Public Class StudyMemberViewModel
                 If Attached() = True Then
                     ParentCollection.Modified = True
                 Else
-                    CType(Me, Tortenix.Core.ViewModels.CommonViewModel).Modified = True
+                    Me.Modified = True
                 End If
 
             End If
@@ -666,7 +666,7 @@ Partial Public Class StudyMemberViewModel
                 If Attached() = True Then
                     ParentCollection.Modified = True
                 Else
-                    CType(Me, Tortenix.Core.ViewModels.CommonViewModel).Modified = True
+                    Me.Modified = True
                 End If
             End If
         End Set

@@ -153,7 +153,7 @@ Partial Public Class TuitionApplicantViewModel
                 If Attached Then
                     ParentCollection.Modified = True
                 Else
-                    CType(Me, CommonViewModel).Modified = True
+                    Me.Modified = True
                 End If
             End If
         End Set
@@ -293,7 +293,7 @@ Partial Public Class TuitionApplicantViewModel
                 If Attached Then
                     ParentCollection.Modified = True
                 Else
-                    CType(Me, CommonViewModel).Modified = True
+                    Me.Modified = True
                 End If
             End If
         End Set

@@ -24,7 +24,7 @@ Public Class VenueRoomViewModelCollection
         If ParentViewModel Is Nothing Then
             Me.ParentViewModel = ParentRecordCardViewModel
         Else
-            Me.ParentViewModel = ParentViewModel
+            Me.ParentViewModel = CType(ParentViewModel, IUpdateableViewModel)
         End If
         Me.IsDependancyViewModel = IsDependancyViewModel
         MyBase.ParentContainerViewModel = ParentContainerViewModel

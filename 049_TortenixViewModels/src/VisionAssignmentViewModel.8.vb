@@ -371,7 +371,7 @@ Partial Public Class VisionAssignmentViewModel
                 Else
                     ' The cast makes the call go through the Modified member as declared on
                     ' CommonViewModel.
-                    CType(Me, CommonViewModel).Modified = True
+                    Me.Modified = True
                 End If
             End If
         End Set

@@ -519,7 +519,7 @@ Public Class VisionObservationSectionViewModel
         If ViewModel Is Nothing Then
             Me.ParentViewModel = ParentRecordCardViewModel
         Else
-            Me.ParentViewModel = ViewModel
+            Me.ParentViewModel = CType(ViewModel, IUpdateableViewModel)
         End If
     End Sub
 
