@@ -42,6 +42,10 @@ Public Class Connection
         Description = Excel
         avinfo = Excel
         Insight = None
+        ' Names that the Dashboard (006) uses: a SQL Server connection and a cloud one.
+        SQLConnected = SQLServer
+        CloudConnected = Cloud
+        DatabaseInfoOnLinux = Cloud
     End Enum
 
     Private m_ConnectionID As String

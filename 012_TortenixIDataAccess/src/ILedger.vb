@@ -56,4 +56,21 @@ Public Interface ILedger
     <SvcErrorHandlerBehaviour()>
     Sub CalculateDirectDebitsForDebtorList(ByVal ConnectionKey As ConnectionContext, DebtorIDList As List(Of Guid), BillingType As Nullable(Of Guid), BillingPeriodFromDate As Date, NoOfMonths As Integer, UpdateContext As UpdateContext)
 
+    ''' <summary>
+    ''' Allocates a debtor's open ledger items against each other, taking those posted before
+    ''' UntilDate.
+    ''' </summary>
+    <OperationContract()>
+    <Operation()>
+    <SvcErrorHandlerBehaviour()>
+    Sub AllocateDebtorLedgerBalances(ByVal ConnectionKey As ConnectionContext, ByVal Debtor As Guid, ByVal UntilDate As Date, ByVal UpdateContext As UpdateContext)
+
+    ''' <summary>
+    ''' Raises the late payment charges due at ProcessDate and returns how many were raised.
+    ''' </summary>
+    <OperationContract()>
+    <Operation()>
+    <SvcErrorHandlerBehaviour()>
+    Function ProcessLatePayment(ByVal ConnectionKey As ConnectionContext, ByVal ProcessDate As Date) As Integer
+
 End Interface

@@ -1499,6 +1499,7 @@ Public Class TortenixCoreEnums
         _Unknown = ViewMode
         Completion = ViewMode
         EditValue = EditMode
+        ModifiedCopy = ViewMode
     End Enum
 
     Public Enum NotificationTypeEnum

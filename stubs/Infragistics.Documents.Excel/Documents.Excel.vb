@@ -123,6 +123,11 @@ Namespace Infragistics.Documents.Excel
             End Using
         End Sub
 
+        ''' <summary>As Save(fileName); the callers pass no save options.</summary>
+        Public Sub Save(fileName As String, saveOptions As Object)
+            Save(fileName)
+        End Sub
+
         Public Sub Save(stream As Stream)
             Dim ns = "urn:schemas-microsoft-com:office:spreadsheet"
             Using w = XmlWriter.Create(stream, New XmlWriterSettings() With {.Indent = True})

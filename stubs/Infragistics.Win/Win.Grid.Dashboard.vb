@@ -26,6 +26,8 @@ Namespace Infragistics.Win.UltraWinGrid
         [Second] = 11
         [DateTime] = 12
         FirstThreeCharacters = 13
+        ''' <summary>Added to a mode: the column groups its rows with no group-by header of its own.</summary>
+        Hidden = 14
     End Enum
 
     Public Enum SiblingRow
@@ -201,6 +203,8 @@ Namespace Infragistics.Win.UltraWinGrid
             End Get
         End Property
         Public Event BeforeRowExpanded As EventHandler(Of CancelableRowEventArgs)
+        Public Event AfterRowExpanded As EventHandler(Of RowEventArgs)
+        Public Event AfterRowCollapsed As EventHandler(Of RowEventArgs)
     End Class
 
     Partial Public Class UltraCombo
@@ -263,6 +267,10 @@ Namespace Infragistics.Win.UltraWinGrid
     End Class
 
     Partial Public Class UltraGridRow
+        ''' <summary>Refreshes the row (and, with recursive, its child rows: the stand-in's rows have none).</summary>
+        Public Sub Refresh(action As RefreshRow, recursive As Boolean)
+            Refresh(action)
+        End Sub
         ''' <summary>The row's first or last child row; the stand-in's rows have none, so Nothing.</summary>
         Public Function GetChild(which As ChildRow) As UltraGridRow
             Return Nothing
@@ -299,6 +307,10 @@ Namespace Infragistics.Win.UltraWinGrid
     End Class
 
     Partial Public Class RowsCollection
+        ''' <summary>Refreshes the rows (and, with recursive, their child rows: the stand-in's rows have none).</summary>
+        Public Sub Refresh(action As RefreshRow, recursive As Boolean)
+            Refresh(action)
+        End Sub
         ''' <summary>Moves the row to the given place among the rows.</summary>
         Public Sub Move(row As UltraGridRow, newIndex As Integer)
             If Not Items.Contains(row) Then Return
