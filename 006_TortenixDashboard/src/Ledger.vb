@@ -63,4 +63,12 @@ Public Class Ledger
         Client.CalculateDirectDebitsForDebtorList(ConnectionKey, DebtorIDList, BillingType, BillingPeriodFromDate, NoOfMonths, UpdateContext)
     End Sub
 
+    Public Sub AllocateDebtorLedgerBalances(Debtor As Guid, UntilDate As Date, UpdateContext As UpdateContext)
+        Client.AllocateDebtorLedgerBalances(ConnectionKey, Debtor, UntilDate, UpdateContext)
+    End Sub
+
+    Public Function ProcessLatePayment(ProcessDate As Date) As Integer
+        Return Client.ProcessLatePayment(ConnectionKey, ProcessDate)
+    End Function
+
 End Class

@@ -11,6 +11,17 @@ Partial Public Class PluginDefinition
     Implements IPluginDefinitionInterface
 
     ''' <summary>
+    ''' Whom an activity plan or unscheduled requirements report covers. School and Centre carry the
+    ''' contact category values that frmPrintActivityPlan.Display and frmPrintUnscheduledRequirement.Display
+    ''' test for (8 and 16); any other value selects groups.
+    ''' </summary>
+    Public Enum SchoolCentre
+        Group = 0
+        School = 8
+        Centre = 16
+    End Enum
+
+    ''' <summary>
     ''' Maps a menu FunctionKey to the window it opens. Maintenance screens get dspType, id and
     ''' LookupViewDatasource passed through unchanged. Reports, imports and processing windows take
     ''' none of these. A key with no matching label falls to Case Else, which shows a message

@@ -53,13 +53,210 @@ Partial Public Class ResourceMobileDatabaseSync
 
     End Sub
 
+    ''' <summary>
+    ''' Reads the changes waiting in the mobile database's tblSyncQueue (no SyncDate yet), pushes them
+    ''' to the server through UpdateServerDatabase and stamps their queue entries as sent. A missing
+    ''' mobile database or an error that stops the push is added to Messages; failed saves of single
+    ''' records come back in Warnings.
+    ''' </summary>
+    Private Sub SynchroniseMobileDatabaseChangesToServer(ByVal State As frmResourceSync.InitialiseDatabaseState,
+                                                         ByVal Messages As List(Of String),
+                                                         ByVal Warnings As List(Of String))
+
+        Dim dbPath As String = ResourceMobileShared.FilePath_Desktop_MobileDatabase
+        If Not IO.File.Exists(dbPath) Then
+            Messages.Add(String.Format("The mobile database '{0}' could not be found. Please re-initialise the mobile database.", dbPath))
+            Exit Sub
+        End If
+
+        Dim ResourceSyncItems As New List(Of ResourceSyncItem)
+        Dim ResourceHireLoanAssignmentSyncItems As New List(Of ResourceHireLoanAssignmentSyncItem)
+        Dim ResourceHireLoanRequirementSyncItems As New List(Of ResourceHireLoanRequirementSyncItem)
+        Dim ResourceHireLoanSyncItems As New List(Of ResourceHireLoanSyncItem)
+        Dim ResourceRepairSyncItems As New List(Of ResourceRepairSyncItem)
+
+        Try
+            Using cnn As New Microsoft.SqlServerCe.Client.SqlCeConnection(String.Format("Data Source={0}", dbPath))
+                cnn.Open()
+
+                State.SetStatustTextDelegate.DynamicInvoke("Reading Mobile Database Changes")
+                Dim SyncQueues As List(Of SyncQueue) = GetCESyncQueue(cnn)
+
+                ' Each queue entry names the table and key of a record added or changed on the
+                ' device; the record is read as it stands now. A record no longer on the device has
+                ' nothing to send.
+                For Each Queue As SyncQueue In SyncQueues
+                    Select Case Queue.TableName.ToLower
+                        Case "tblresource"
+                            Dim dto As dtoResourceSyncResource = GetCEResource(cnn, Queue.RecordID)
+                            If dto IsNot Nothing Then ResourceSyncItems.Add(New ResourceSyncItem With {.SyncQueue = Queue, .dtoResourceSyncResource = dto})
+                        Case "tblresourcehireloan"
+                            Dim dto As dtoResourceSyncResourceHireLoan = GetCEResourceHireLoan(cnn, Queue.RecordID)
+                            If dto IsNot Nothing Then ResourceHireLoanSyncItems.Add(New ResourceHireLoanSyncItem With {.SyncQueue = Queue, .dtoResourceSyncResourceHireLoan = dto})
+                        Case "tblresourcehireloanrequirement"
+                            Dim dto As dtoResourceSyncResourceHireLoanRequirement = GetCEResourceHireLoanRequirement(cnn, Queue.RecordID)
+                            If dto IsNot Nothing Then ResourceHireLoanRequirementSyncItems.Add(New ResourceHireLoanRequirementSyncItem With {.SyncQueue = Queue, .dtoResourceSyncResourceHireLoanRequirement = dto})
+                        Case "tblresourcehireloanassignment"
+                            Dim dto As dtoResourceSyncResourceHireLoanAssignment = GetCEResourceHireLoanAssignment(cnn, Queue.RecordID)
+                            If dto IsNot Nothing Then ResourceHireLoanAssignmentSyncItems.Add(New ResourceHireLoanAssignmentSyncItem With {.SyncQueue = Queue, .dtoResourceSyncResourceHireLoanAssignment = dto})
+                        Case "tblresourcerepair"
+                            Dim dto As dtoResourceSyncResourceRepair = GetCEResourceRepair(cnn, Queue.RecordID)
+                            If dto IsNot Nothing Then ResourceRepairSyncItems.Add(New ResourceRepairSyncItem With {.SyncQueue = Queue, .dtoResourceSyncResourceRepair = dto})
+                    End Select
+                Next
+
+                UpdateServerDatabase(State _
+                                   , ResourceSyncItems _
+                                   , ResourceHireLoanSyncItems _
+                                   , ResourceHireLoanRequirementSyncItems _
+                                   , ResourceHireLoanAssignmentSyncItems _
+                                   , ResourceRepairSyncItems _
+                                   , Warnings)
+
+                ' The push has run through: every entry read is stamped, so it is not sent again.
+                For Each Queue As SyncQueue In SyncQueues
+                    UpdateCESyncQueue(cnn, Queue.SyncQueue)
+                Next
+            End Using
+
+        Catch ex As Exception
+            Messages.Add(String.Format("An Error has occurred during 'Updating Server Database'; [{0}]", ex.Message))
+        End Try
+
+    End Sub
+
+    ''' <summary>
+    ''' The queue entries of the mobile database not yet sent, in the order they were made.
+    ''' </summary>
+    Private Function GetCESyncQueue(cnn As Microsoft.SqlServerCe.Client.SqlCeConnection) As List(Of SyncQueue)
+        Dim ret As New List(Of SyncQueue)
+        Using cmd As New Microsoft.SqlServerCe.Client.SqlCeCommand("select SyncQueue, TableName, RecordID, RowState from tblSyncQueue where SyncDate is null order by SyncQueue", cnn)
+            Using rdr As Microsoft.SqlServerCe.Client.SqlCeDataReader = cmd.ExecuteReader()
+                Do While rdr.Read()
+                    ret.Add(New SyncQueue With {.SyncQueue = CInt(rdr("SyncQueue")),
+                                                .TableName = CStr(rdr("TableName")),
+                                                .RecordID = CType(rdr("RecordID"), Guid),
+                                                .RowState = CInt(rdr("RowState"))})
+                Loop
+            End Using
+        End Using
+        Return ret
+    End Function
+
+    ''' <summary>
+    ''' Brings the mobile tables into line with the server's lists: records the device has and the
+    ''' server has are updated, records only the server has are inserted, and records only the
+    ''' device has are deleted (hires and resources are kept, as no delete is written for them).
+    ''' Parents are written before the records that refer to them. An error stops the pass and is
+    ''' added to Messages.
+    ''' </summary>
+    Private Sub SynchroniseServerChangesToMobileDatabase(ByVal State As frmResourceSync.InitialiseDatabaseState,
+                                                         ByVal Messages As List(Of String))
+
+        Dim StatusPrefix As String = "Updating Mobile Database"
+        Dim dText As [Delegate] = State.SetStatustTextDelegate
+        Dim dMaximum As [Delegate] = State.SetProgressMaximumDelegate
+        Dim dValue As [Delegate] = State.SetProgressValueDelegate
+        Dim dbPath As String = ResourceMobileShared.FilePath_Desktop_MobileDatabase
+
+        Try
+            Using cnn As New Microsoft.SqlServerCe.Client.SqlCeConnection(String.Format("Data Source={0}", dbPath))
+                cnn.Open()
+                Using Proxy As New ResourceSync(Common.ConnectionKey)
+
+                    dText.DynamicInvoke(StatusPrefix)
+
+                    Dim Repairers As List(Of dtoResourceSyncRepairer) = Proxy.GetRepairers()
+                    Dim Keys As List(Of Guid) = GetCEKeys(cnn, "tblRepairer", "RepairerId")
+                    DeleteRepairers(cnn, Keys.Except(Repairers.Select(Function(r) r.RepairerId)).ToList, StatusPrefix, dText, dMaximum, dValue)
+                    UpdateRepairers(cnn, Repairers.Where(Function(r) Keys.Contains(r.RepairerId)).ToList, StatusPrefix, dText, dMaximum, dValue)
+                    InsertRepairers(cnn, Repairers.Where(Function(r) Not Keys.Contains(r.RepairerId)).ToList, StatusPrefix, dText, dMaximum, dValue)
+
+                    Dim Schools As List(Of dtoResourceSyncSchool) = Proxy.GetSchools()
+                    Keys = GetCEKeys(cnn, "tblSchool", "SchoolId")
+                    DeleteSchools(cnn, Keys.Except(Schools.Select(Function(r) r.SchoolId)).ToList, StatusPrefix, dText, dMaximum, dValue)
+                    UpdateSchools(cnn, Schools.Where(Function(r) Keys.Contains(r.SchoolId)).ToList, StatusPrefix, dText, dMaximum, dValue)
+                    InsertSchools(cnn, Schools.Where(Function(r) Not Keys.Contains(r.SchoolId)).ToList, StatusPrefix, dText, dMaximum, dValue)
+
+                    Dim Teachers As List(Of dtoResourceSyncTeacher) = Proxy.GetTeachers()
+                    Keys = GetCEKeys(cnn, "tblTeacher", "TeacherId")
+                    DeleteTeachers(cnn, Keys.Except(Teachers.Select(Function(r) r.TeacherId)).ToList, StatusPrefix, dText, dMaximum, dValue)
+                    UpdateTeachers(cnn, Teachers.Where(Function(r) Keys.Contains(r.TeacherId)).ToList, StatusPrefix, dText, dMaximum, dValue)
+                    InsertTeachers(cnn, Teachers.Where(Function(r) Not Keys.Contains(r.TeacherId)).ToList, StatusPrefix, dText, dMaximum, dValue)
+
+                    Dim Locations As List(Of dtoResourceSyncResourceLocation) = Proxy.GetResourceLocations()
+                    Keys = GetCEKeys(cnn, "tblResourceLocation", "ResourceLocation")
+                    DeleteResourceLocations(cnn, Keys.Except(Locations.Select(Function(r) r.ResourceLocation)).ToList, StatusPrefix, dText, dMaximum, dValue)
+                    UpdateResourceLocations(cnn, Locations.Where(Function(r) Keys.Contains(r.ResourceLocation)).ToList, StatusPrefix, dText, dMaximum, dValue)
+                    InsertResourceLocations(cnn, Locations.Where(Function(r) Not Keys.Contains(r.ResourceLocation)).ToList, StatusPrefix, dText, dMaximum, dValue)
+
+                    Dim ResourceTypes As List(Of dtoResourceSyncResourceType) = Proxy.GetResourceTypes()
+                    Keys = GetCEKeys(cnn, "tblResourceType", "ResourceType")
+                    DeleteResourceTypes(cnn, Keys.Except(ResourceTypes.Select(Function(r) r.ResourceType)).ToList, StatusPrefix, dText, dMaximum, dValue)
+                    UpdateResourceTypes(cnn, ResourceTypes.Where(Function(r) Keys.Contains(r.ResourceType)).ToList, StatusPrefix, dText, dMaximum, dValue)
+                    InsertResourceTypes(cnn, ResourceTypes.Where(Function(r) Not Keys.Contains(r.ResourceType)).ToList, StatusPrefix, dText, dMaximum, dValue)
+
+                    Dim Resources As List(Of dtoResourceSyncResource) = Proxy.GetResources()
+                    Keys = GetCEKeys(cnn, "tblResource", "ResourceId")
+                    UpdateResources(cnn, Resources.Where(Function(r) Keys.Contains(r.ResourceId)).ToList, StatusPrefix, dText, dMaximum, dValue)
+                    InsertResources(cnn, Resources.Where(Function(r) Not Keys.Contains(r.ResourceId)).ToList, StatusPrefix, dText, dMaximum, dValue)
+
+                    Dim Hires As List(Of dtoResourceSyncResourceHireLoan) = Proxy.GetResourceHireLoans()
+                    Keys = GetCEKeys(cnn, "tblResourceHireLoan", "HireId")
+                    UpdateResourceHireLoans(cnn, Hires.Where(Function(r) Keys.Contains(r.HireId)).ToList, StatusPrefix, dText, dMaximum, dValue)
+                    InsertResourceHireLoans(cnn, Hires.Where(Function(r) Not Keys.Contains(r.HireId)).ToList, StatusPrefix, dText, dMaximum, dValue)
+
+                    Dim Requirements As List(Of dtoResourceSyncResourceHireLoanRequirement) = Proxy.GetResourceHireLoanRequirements()
+                    Keys = GetCEKeys(cnn, "tblResourceHireLoanRequirement", "ResourceHireLoanRequirement")
+                    DeleteResourceHireLoanRequirements(cnn, Keys.Except(Requirements.Select(Function(r) r.ResourceHireLoanRequirement)).ToList, StatusPrefix, dText, dMaximum, dValue)
+                    UpdateResourceHireLoanRequirements(cnn, Requirements.Where(Function(r) Keys.Contains(r.ResourceHireLoanRequirement)).ToList, StatusPrefix, dText, dMaximum, dValue)
+                    InsertResourceHireLoanRequirements(cnn, Requirements.Where(Function(r) Not Keys.Contains(r.ResourceHireLoanRequirement)).ToList, StatusPrefix, dText, dMaximum, dValue)
+
+                    Dim Assignments As List(Of dtoResourceSyncResourceHireLoanAssignment) = Proxy.GetResourceHireLoanAssignments()
+                    Keys = GetCEKeys(cnn, "tblResourceHireLoanAssignment", "ResourceHireLoanAssignment")
+                    DeleteResourceHireLoanAssignments(cnn, Keys.Except(Assignments.Select(Function(r) r.ResourceHireLoanAssignment)).ToList, StatusPrefix, dText, dMaximum, dValue)
+                    UpdateResourceHireLoanAssignments(cnn, Assignments.Where(Function(r) Keys.Contains(r.ResourceHireLoanAssignment)).ToList, StatusPrefix, dText, dMaximum, dValue)
+                    InsertResourceHireLoanAssignments(cnn, Assignments.Where(Function(r) Not Keys.Contains(r.ResourceHireLoanAssignment)).ToList, StatusPrefix, dText, dMaximum, dValue)
+
+                    Dim Repairs As List(Of dtoResourceSyncResourceRepair) = Proxy.GetResourceRepairs()
+                    Keys = GetCEKeys(cnn, "tblResourceRepair", "ResourceRepairID")
+                    DeleteResourceRepairs(cnn, Keys.Except(Repairs.Select(Function(r) r.ResourceRepairID)).ToList, StatusPrefix, dText, dMaximum, dValue)
+                    UpdateResourceRepairs(cnn, Repairs.Where(Function(r) Keys.Contains(r.ResourceRepairID)).ToList, StatusPrefix, dText, dMaximum, dValue)
+                    InsertResourceRepairs(cnn, Repairs.Where(Function(r) Not Keys.Contains(r.ResourceRepairID)).ToList, StatusPrefix, dText, dMaximum, dValue)
+
+                End Using
+            End Using
+
+            dValue.DynamicInvoke(0)
+            dMaximum.DynamicInvoke(0)
+            dText.DynamicInvoke("Synchronisation Complete.")
+
+        Catch ex As Exception
+            Messages.Add(String.Format("An Error has occurred during '{0}'; [{1}]", StatusPrefix, ex.Message))
+        End Try
+
+    End Sub
+
+    ''' <summary>
+    ''' The keys of every row of a mobile table.
+    ''' </summary>
+    Private Function GetCEKeys(cnn As Microsoft.SqlServerCe.Client.SqlCeConnection, TableName As String, KeyColumn As String) As List(Of Guid)
+        Dim ret As New List(Of Guid)
+        Using cmd As New Microsoft.SqlServerCe.Client.SqlCeCommand(String.Format("select [{0}] from [{1}]", KeyColumn, TableName), cnn)
+            Using rdr As Microsoft.SqlServerCe.Client.SqlCeDataReader = cmd.ExecuteReader()
+                Do While rdr.Read()
+                    ret.Add(CType(rdr(0), Guid))
+                Loop
+            End Using
+        End Using
+        Return ret
+    End Function
+
 #Region "Test Sync"
 
     ''' <summary>
-    ''' Pushes mobile changes to the server in this order: resources, hires, requirements,
-    ''' assignments, repairs. Parents go first because later sections look up their resource or hire
-    ''' on the server. Each section reports progress through the given delegates, so none of them
-    ''' may be Nothing.
+    ''' Pushes the fixed sample changes of GetTestMobileChanges to the server through
+    ''' UpdateServerDatabase, reporting progress through the given delegates (none may be Nothing).
     ''' </summary>
     Public Sub TestSync(ByVal UpdateContext As UpdateContext,
                         ByVal SetProgressMaximumDelegate As dsetProgressMaximum,
@@ -76,7 +273,6 @@ Partial Public Class ResourceMobileDatabaseSync
         State.ApplicationUpdateRequired = False
 
         Dim Warnings As New List(Of String)
-        Dim CurrentProcess As String = ""
 
         Dim ResourceSyncItems As New List(Of ResourceSyncItem)
         Dim ResourceHireLoanAssignmentSyncItems As New List(Of ResourceHireLoanAssignmentSyncItem)
@@ -92,6 +288,32 @@ Partial Public Class ResourceMobileDatabaseSync
                               , State.SetProgressMaximumDelegate _
                               , State.SetProgressValueDelegate _
                               , State.SetStatustTextDelegate)
+
+        UpdateServerDatabase(State _
+                           , ResourceSyncItems _
+                           , ResourceHireLoanSyncItems _
+                           , ResourceHireLoanRequirementSyncItems _
+                           , ResourceHireLoanAssignmentSyncItems _
+                           , ResourceRepairSyncItems _
+                           , Warnings)
+
+    End Sub
+
+    ''' <summary>
+    ''' Pushes mobile changes to the server in this order: resources, hires, requirements,
+    ''' assignments, repairs. Parents go first because later sections look up their resource or hire
+    ''' on the server. Each section reports progress through the state's delegates, so none of them
+    ''' may be Nothing. Failed saves are added to Warnings; any other error is thrown.
+    ''' </summary>
+    Private Sub UpdateServerDatabase(ByVal State As frmResourceSync.InitialiseDatabaseState,
+                                     ByVal ResourceSyncItems As List(Of ResourceSyncItem),
+                                     ByVal ResourceHireLoanSyncItems As List(Of ResourceHireLoanSyncItem),
+                                     ByVal ResourceHireLoanRequirementSyncItems As List(Of ResourceHireLoanRequirementSyncItem),
+                                     ByVal ResourceHireLoanAssignmentSyncItems As List(Of ResourceHireLoanAssignmentSyncItem),
+                                     ByVal ResourceRepairSyncItems As List(Of ResourceRepairSyncItem),
+                                     ByVal Warnings As List(Of String))
+
+        Dim CurrentProcess As String = ""
 
         'Items
         CurrentProcess = "Updating Server Database"
@@ -315,7 +537,7 @@ Partial Public Class ResourceMobileDatabaseSync
 
             Catch ex As Exception
                 ' Rethrows unchanged. Any error not already turned into a warning, such as a
-                ' failed contact lookup, ends TestSync and skips every later section.
+                ' failed contact lookup, ends the push and skips every later section.
                 Throw
             End Try
         Next
@@ -376,7 +598,7 @@ Partial Public Class ResourceMobileDatabaseSync
 
                             ' A modified requirement is found through its parent hire.
                             ' SingleOrDefault throws if the hire holds more than one requirement
-                            ' with this ID. That throw is outside the Try, so it ends TestSync.
+                            ' with this ID. That throw is outside the Try, so it ends the push.
                             Dim tblResourceHireLoan As tblResourceHireLoan = daResourceHireLoan.GetResourceHireLoanByRequirement(SyncItem.dtoResourceSyncResourceHireLoanRequirement.ResourceHireLoanRequirement)
 
                             If tblResourceHireLoan Is Nothing Then
@@ -564,7 +786,7 @@ Partial Public Class ResourceMobileDatabaseSync
                                 End If
                         End Select
                     Catch ex As Exception
-                        ' Rethrows unchanged, so an error from a lookup here ends TestSync. Only
+                        ' Rethrows unchanged, so an error from a lookup here ends the push. Only
                         ' failures while saving become warnings.
                         Throw
                     End Try

@@ -445,6 +445,103 @@ Partial Public Class ResourceMobileDatabaseSync
     End Sub
 #End Region
 
+#Region "Resources"
+
+    ''' <summary>
+    ''' The columns of tblResource as GetCEResource reads them. Only the key is added for a delete.
+    ''' </summary>
+    Private Sub AddResourceCommandParameters(cmd As SqlCeCommand,
+                                             isDelete As Boolean)
+        cmd.Parameters.Add("@ResourceId", SqlDbType.UniqueIdentifier, 16)
+        If isDelete = False Then
+            cmd.Parameters.Add("@SerialNo", SqlDbType.NVarChar, 50)
+            cmd.Parameters.Add("@RefID", SqlDbType.NVarChar, 50)
+            cmd.Parameters.Add("@DisposedOfReason", SqlDbType.NVarChar, 1)
+            cmd.Parameters.Add("@DisposedOfDate", SqlDbType.DateTime, 8)
+            cmd.Parameters.Add("@DateLastTested", SqlDbType.DateTime, 8)
+            cmd.Parameters.Add("@DateLastStockTake", SqlDbType.DateTime, 8)
+            cmd.Parameters.Add("@ResourceType", SqlDbType.UniqueIdentifier, 16)
+            cmd.Parameters.Add("@ResourceLocation", SqlDbType.UniqueIdentifier, 16)
+            cmd.Parameters.Add("@Barcode", SqlDbType.NVarChar, 50)
+            cmd.Parameters.Add("@ResourceStatus", SqlDbType.Int, 4)
+            cmd.Parameters.Add("@Notes", SqlDbType.NVarChar, 4000)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Use this only on commands built with isDelete = False. Dates not set go in as nulls, and the
+    ''' status as its integer value, as the initialise writes it.
+    ''' </summary>
+    Private Sub SetResourceCommandParameters(cmd As SqlCeCommand,
+                                             dtoResourceSyncResource As dtoResourceSyncResource)
+        With dtoResourceSyncResource
+            cmd.Parameters("@ResourceId").Value = .ResourceId
+            cmd.Parameters("@SerialNo").Value = If(.SerialNo, "")
+            cmd.Parameters("@RefID").Value = If(.RefID, "")
+            cmd.Parameters("@DisposedOfReason").Value = If(.DisposedOfReason, "")
+            cmd.Parameters("@DisposedOfDate").Value = If(.DisposedOfDate.HasValue, CObj(.DisposedOfDate.Value), DBNull.Value)
+            cmd.Parameters("@DateLastTested").Value = If(.DateLastTested.HasValue, CObj(.DateLastTested.Value), DBNull.Value)
+            cmd.Parameters("@DateLastStockTake").Value = If(.DateLastStockTake.HasValue, CObj(.DateLastStockTake.Value), DBNull.Value)
+            cmd.Parameters("@ResourceType").Value = .ResourceType
+            cmd.Parameters("@ResourceLocation").Value = .ResourceLocation
+            cmd.Parameters("@Barcode").Value = If(.Barcode, "")
+            cmd.Parameters("@ResourceStatus").Value = CInt(.ResourceStatus)
+            cmd.Parameters("@Notes").Value = If(.Notes, "")
+        End With
+    End Sub
+
+    ''' <summary>
+    ''' Overwrites every column of the rows matched by key. A record with no row on the device
+    ''' changes nothing.
+    ''' </summary>
+    Private Sub UpdateResources(cnn As SqlCeConnection,
+                                dtoResourceSyncList As List(Of dtoResourceSyncResource),
+                                StatusPrefix As String,
+                                dSetStatusText As [Delegate],
+                                dSetProgressMaximum As [Delegate],
+                                dSetProgressValue As [Delegate])
+
+        dSetProgressMaximum.DynamicInvoke(dtoResourceSyncList.Count)
+        Using cmd As New SqlCeCommand("Update [tblResource] set [SerialNo]=@SerialNo,[RefID]=@RefID,[DisposedOfReason]=@DisposedOfReason,[DisposedOfDate]=@DisposedOfDate,[DateLastTested]=@DateLastTested,[DateLastStockTake]=@DateLastStockTake,[ResourceType]=@ResourceType,[ResourceLocation]=@ResourceLocation,[Barcode]=@Barcode,[ResourceStatus]=@ResourceStatus,[Notes]=@Notes where [ResourceId]=@ResourceId;", cnn)
+            AddResourceCommandParameters(cmd, False)
+            cmd.Prepare()
+            Dim i As Integer = 0
+            For Each dtoResourceSyncResource In dtoResourceSyncList
+                i += 1
+                dSetStatusText.DynamicInvoke($"{StatusPrefix} - Updating Resources {i}/{dtoResourceSyncList.Count}")
+                dSetProgressValue.DynamicInvoke(i)
+                SetResourceCommandParameters(cmd, dtoResourceSyncResource)
+                cmd.ExecuteNonQuery()
+            Next
+        End Using
+
+    End Sub
+
+    Private Sub InsertResources(cnn As SqlCeConnection,
+                                dtoResourceSyncList As List(Of dtoResourceSyncResource),
+                                StatusPrefix As String,
+                                dSetStatusText As [Delegate],
+                                dSetProgressMaximum As [Delegate],
+                                dSetProgressValue As [Delegate])
+
+        dSetProgressMaximum.DynamicInvoke(dtoResourceSyncList.Count)
+        Using cmd As New SqlCeCommand("INSERT INTO [tblResource] ([ResourceId],[SerialNo],[RefID],[DisposedOfReason],[DisposedOfDate],[DateLastTested],[DateLastStockTake],[ResourceType],[ResourceLocation],[Barcode],[ResourceStatus],[Notes]) VALUES (@ResourceId,@SerialNo,@RefID,@DisposedOfReason,@DisposedOfDate,@DateLastTested,@DateLastStockTake,@ResourceType,@ResourceLocation,@Barcode,@ResourceStatus,@Notes);", cnn)
+            AddResourceCommandParameters(cmd, False)
+            cmd.Prepare()
+            Dim i As Integer = 0
+            For Each dtoResourceSyncResource In dtoResourceSyncList
+                i += 1
+                dSetStatusText.DynamicInvoke($"{StatusPrefix} - Inserting Resources {i}/{dtoResourceSyncList.Count}")
+                dSetProgressValue.DynamicInvoke(i)
+                SetResourceCommandParameters(cmd, dtoResourceSyncResource)
+                cmd.ExecuteNonQuery()
+            Next
+        End Using
+
+    End Sub
+
+#End Region
+
 #Region "Functions"
 
     ''' <summary>

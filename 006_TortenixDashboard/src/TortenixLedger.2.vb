@@ -145,7 +145,7 @@ Partial Public Class TortenixLedger
 
             ' The list is refilled in place rather than replaced, because bsLedger was bound to
             ' this same instance in the constructor.
-            vw_LedgerList.AddRange(bsLedger.GetLedger(AllocationType, m_Debtor))
+            vw_LedgerList.AddRange(bsLedger.GetLedger(m_Debtor, AllocationType))
         End Using
 
         Using bsLedgerAllocation As New LedgerAllocation(Common.ConnectionKey)

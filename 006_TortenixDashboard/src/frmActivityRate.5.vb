@@ -12,6 +12,57 @@ Partial Public Class frmActivityRate
     End Function
 
     ''' <summary>
+    ''' The banding option (standard or progressive) only applies to a banded charge, so it shows
+    ''' only when a band type other than none is chosen.
+    ''' </summary>
+    Private Sub RefreshBandTypeVisibility()
+        gbxBandingOption.Visible = Not rdoBTNone.Checked
+    End Sub
+
+    ''' <summary>
+    ''' Shows only the charges of the active rate tab (DD or non-DD) and the active funding tab.
+    ''' </summary>
+    Private Sub refreshActivityRateChargeFilter()
+        If dgActivityRateCharge.DisplayLayout.Bands(0).Columns.Count = 0 Then Exit Sub
+        With dgActivityRateCharge.DisplayLayout.Bands(0)
+            .ColumnFilters("DDRate").FilterConditions.Clear()
+            .ColumnFilters("DDRate").FilterConditions.Add(FilterComparisionOperator.Equals, DDRateFilter)
+            .ColumnFilters("Funding").FilterConditions.Clear()
+            .ColumnFilters("Funding").FilterConditions.Add(FilterComparisionOperator.Equals, FundingFilter)
+        End With
+        dgActivityRateCharge.DisplayLayout.RefreshFilters()
+    End Sub
+
+    ''' <summary>
+    ''' One charges tab per funding source, captioned with its description (FundingFilter finds the
+    ''' funding by that caption). Returns False when there is no funding source to charge for or the
+    ''' sources can't be read.
+    ''' </summary>
+    Private Function DefineFundingTabs() As Boolean
+        Try
+            Dim FundingRecords As List(Of DataObject.dtoFundingLookup)
+            Using FC As New Funding(CoreV4.Common.ConnectionKey)
+                FundingRecords = FC.FundingLookup(False)
+            End Using
+            If FundingRecords.Count = 0 Then
+                ShowErrorMessage("Please set up a funding source before entering charges", "Charge")
+                Return False
+            End If
+
+            tabCharges.Tabs.Clear()
+            For Each rcd As DataObject.dtoFundingLookup In FundingRecords
+                tabCharges.Tabs.Add(rcd.ID.Value.ToString, rcd.FundingDsc)
+            Next
+            tabCharges.ActiveTab = tabCharges.Tabs(0)
+            refreshActivityRateChargeFilter()
+            Return True
+        Catch ex As Exception
+            ShowErrorMessage(ex.Message, "Charge")
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>
     ''' A tab change on either control refreshes the same charge filter, whichever tab becomes
     ''' active.
     ''' </summary>

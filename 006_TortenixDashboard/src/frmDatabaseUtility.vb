@@ -260,8 +260,8 @@ Partial Public Class frmDatabaseUtility
 
     Private Sub TestResourceSync()
         Dim sync As New ResourceMobileDatabaseSync()
-        Dim progressMaximum As New dsetProgressMaximum(AddressOf setProgressMaximum)
-        Dim progressValue As New dsetProgressValue(AddressOf setProgressValue)
+        Dim progressMaximum As New CoreV4.dsetProgressMaximum(AddressOf setProgressMaximum)
+        Dim progressValue As New CoreV4.dsetProgressValue(AddressOf setProgressValue)
         Dim progressText As New dSetProgressText(AddressOf setStatusText)
         sync.TestSync(UpdateContext, progressMaximum, progressValue, progressText)
         CoreFunctions.ShowMessage("Sync Complete", "Sync")

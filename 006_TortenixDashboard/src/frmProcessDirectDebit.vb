@@ -58,7 +58,7 @@ Public Class frmProcessDirectDebit
         ' FIND ALL DIRECT DEBITS TO POST
         Dim DDJournal As DataObject.Models.tblJournal
         Using objPubLed As New Ledger(Common.ConnectionKey)
-            DDJournal = objPubLed.ProcessDirectDebits(Me.Postdate, Common.CurrentCustomer.CustomerNo, Me.tblParameterFinance, Me.UpdateContext)
+            DDJournal = objPubLed.ProcessDirectDebits(Common.CurrentCustomer.CustomerNo, Me.Postdate, Me.tblParameterFinance, Me.UpdateContext)
             If DDJournal IsNot Nothing Then
                 ' A Nothing journal ends the run with no message at all, and an empty journal
                 ' skips allocation and export.

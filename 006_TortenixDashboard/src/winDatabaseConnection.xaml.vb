@@ -68,7 +68,7 @@ Public Class winDatabaseConnection
         End Select
     End Sub
 
-    Private Sub btnOK_Click(sender As Object, e As RoutedEventArgs)
+    Private Sub btnOK_Click(sender As Object, e As Windows.RoutedEventArgs)
 
         Select Case tcDisplay.SelectedIndex
             Case 0
@@ -173,7 +173,7 @@ Public Class winDatabaseConnection
     ''' <summary>
     ''' On any tab but Options, Cancel goes back to Options instead of closing.
     ''' </summary>
-    Private Sub btnCancel_Click(sender As Object, e As RoutedEventArgs)
+    Private Sub btnCancel_Click(sender As Object, e As Windows.RoutedEventArgs)
         Select Case tcDisplay.SelectedIndex
             Case 0
                 Me.DialogResult = False
@@ -195,7 +195,7 @@ Public Class winDatabaseConnection
     ''' The controls on the newly selected tab may not be loaded yet, so the direct Focus call can
     ''' miss. A second attempt is queued.
     ''' </summary>
-    Private Sub tcDisplay_SelectionChanged(sender As Object, e As SelectionChangedEventArgs)
+    Private Sub tcDisplay_SelectionChanged(sender As Object, e As Windows.Controls.SelectionChangedEventArgs)
 
         Select Case tcDisplay.SelectedIndex
             Case 0
@@ -244,7 +244,7 @@ Public Class winDatabaseConnection
 
     End Sub
 
-    Private Sub btnExistingSQL_Click(sender As Object, e As RoutedEventArgs)
+    Private Sub btnExistingSQL_Click(sender As Object, e As Windows.RoutedEventArgs)
         If CurConnection Is Nothing Then
             txtSQLDescription.IsEnabled = True
             txtSQLConnectionID.IsEnabled = True
@@ -259,12 +259,12 @@ Public Class winDatabaseConnection
 
     End Sub
 
-    Private Sub btnExistingCloud_Click(sender As Object, e As RoutedEventArgs)
+    Private Sub btnExistingCloud_Click(sender As Object, e As Windows.RoutedEventArgs)
         tcDisplay.SelectedIndex = 2
         e.Handled = True
     End Sub
 
-    Private Sub btnNewCloud_Click(sender As Object, e As RoutedEventArgs)
+    Private Sub btnNewCloud_Click(sender As Object, e As Windows.RoutedEventArgs)
         tcDisplay.SelectedIndex = 3
         e.Handled = True
 
@@ -540,19 +540,19 @@ Public Class winDatabaseConnection
     ''' <summary>
     ''' Only text drops are accepted. Drop splits the text on "|".
     ''' </summary>
-    Private Sub winDatabaseConnection_DragEnter(sender As Object, e As DragEventArgs) Handles Me.DragEnter
-        If e.Data.GetDataPresent(DataFormats.Text) Then
-            e.Effects = DragDropEffects.Copy
+    Private Sub winDatabaseConnection_DragEnter(sender As Object, e As Windows.DragEventArgs) Handles Me.DragEnter
+        If e.Data.GetDataPresent(Windows.DataFormats.Text) Then
+            e.Effects = Windows.DragDropEffects.Copy
         Else
-            e.Effects = DragDropEffects.None
+            e.Effects = Windows.DragDropEffects.None
         End If
     End Sub
 
-    Private Sub winDatabaseConnection_Drop(sender As Object, e As DragEventArgs) Handles Me.Drop
+    Private Sub winDatabaseConnection_Drop(sender As Object, e As Windows.DragEventArgs) Handles Me.Drop
 
         ' Expects "name|connectionID|password", such as "Shop|42|pw". Fields after the third are
         ' ignored, and fewer than three do nothing.
-        Dim Params() As String = e.Data.GetData(DataFormats.Text).ToString.Split("|"c)
+        Dim Params() As String = e.Data.GetData(Windows.DataFormats.Text).ToString.Split("|"c)
         If Params.Length < 3 Then Exit Sub
 
         ' The description is set only when the SQL tab is showing. The other fields fill

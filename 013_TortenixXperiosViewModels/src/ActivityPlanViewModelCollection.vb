@@ -1155,6 +1155,15 @@ Partial Public Class ActivityPlanViewModelCollection
         End Set
     End Property
 
+    Public Property ShowAppointmentEdit As Boolean
+        Get
+            Return m_ShowAppointmentEdit
+        End Get
+        Set(value As Boolean)
+            ChangePropertyValue(m_ShowAppointmentEdit, value, "ShowAppointmentEdit")
+        End Set
+    End Property
+
     Public Property ShowOptions As Boolean
         Get
             Return m_ShowOptions

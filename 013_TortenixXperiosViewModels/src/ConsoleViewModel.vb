@@ -357,6 +357,12 @@ Partial Public Class ConsoleViewModel
 		End Get
 	End Property
 
+	''' <summary>
+	''' Gets or sets the OK to close flag. While it is False, closing the console first asks the other
+	''' open windows whether they may close.
+	''' </summary>
+	Public Property OKToCloseSoftware As Boolean
+
 	Private m_LKDisplayView As Object
 	Public Property LKDisplayView As Object
 		Get

@@ -296,61 +296,61 @@ Partial Public Class ConsultationEventServiceTypeViewModel
                 ' the text, joined by " And ". Each bit is tested on its own, so several
                 ' categories can appear together. For example, a value with both the
                 ' SchoolTeacher and FETeacher bits set gives "SchoolTeacher And FE Teacher".
-                If (TeacherID_EWCRegistrationCategory And EWCRegistrationCategoryEnum.None) <> 0 Then
+                If (TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.None) <> 0 Then
                     ' The separator is added only after earlier text, so a single matching bit
                     ' gives just its name and no matching bit leaves Dsc as "".
                     If Dsc <> "" Then Dsc &= " And "
                     Dsc &= "None"
                 End If
-                If (TeacherID_EWCRegistrationCategory And EWCRegistrationCategoryEnum.SchoolTeacher) <> 0 Then
+                If (TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.SchoolTeacher) <> 0 Then
                     If Dsc <> "" Then Dsc &= " And "
                     Dsc &= "SchoolTeacher"
                 End If
-                If (TeacherID_EWCRegistrationCategory And EWCRegistrationCategoryEnum.IndependentSpecialPost16InstitutionLearningSupportWorker) <> 0 Then
+                If (TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.IndependentSpecialPost16InstitutionLearningSupportWorker) <> 0 Then
                     If Dsc <> "" Then Dsc &= " And "
                     Dsc &= "Independent Special Post-16 Institution Learning Support Worker"
                 End If
-                If (TeacherID_EWCRegistrationCategory And EWCRegistrationCategoryEnum.YouthWorker) <> 0 Then
+                If (TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.YouthWorker) <> 0 Then
                     If Dsc <> "" Then Dsc &= " And "
                     Dsc &= "Youth Worker"
                 End If
-                If (TeacherID_EWCRegistrationCategory And EWCRegistrationCategoryEnum.PrincipalsAndSeniorLeadersInFE) <> 0 Then
+                If (TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.PrincipalsAndSeniorLeadersInFE) <> 0 Then
                     If Dsc <> "" Then Dsc &= " And "
                     Dsc &= "Principals and senior leaders in further education"
                 End If
-                If (TeacherID_EWCRegistrationCategory And EWCRegistrationCategoryEnum.IndependantSchoolTeacher) <> 0 Then
+                If (TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.IndependantSchoolTeacher) <> 0 Then
                     If Dsc <> "" Then Dsc &= " And "
                     Dsc &= "IndependantSchoolTeacher"
                 End If
-                If (TeacherID_EWCRegistrationCategory And EWCRegistrationCategoryEnum.FELearningSupportWorker) <> 0 Then
+                If (TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.FELearningSupportWorker) <> 0 Then
                     If Dsc <> "" Then Dsc &= " And "
                     Dsc &= "FE Learning Support Worker"
                 End If
-                If (TeacherID_EWCRegistrationCategory And EWCRegistrationCategoryEnum.SchoolLearningSupportWorker) <> 0 Then
+                If (TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.SchoolLearningSupportWorker) <> 0 Then
                     If Dsc <> "" Then Dsc &= " And "
                     Dsc &= "School Learning Support Worker"
                 End If
-                If (TeacherID_EWCRegistrationCategory And EWCRegistrationCategoryEnum.AdultLearningPractitioners) <> 0 Then
+                If (TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.AdultLearningPractitioners) <> 0 Then
                     If Dsc <> "" Then Dsc &= " And "
                     Dsc &= "Adult learning practitioners"
                 End If
-                If (TeacherID_EWCRegistrationCategory And EWCRegistrationCategoryEnum.IndependentSpecialPost16InstitutionTeacher) <> 0 Then
+                If (TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.IndependentSpecialPost16InstitutionTeacher) <> 0 Then
                     If Dsc <> "" Then Dsc &= " And "
                     Dsc &= "Independent Special Post-16 Institution Teacher"
                 End If
-                If (TeacherID_EWCRegistrationCategory And EWCRegistrationCategoryEnum.YouthSupportWorker) <> 0 Then
+                If (TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.YouthSupportWorker) <> 0 Then
                     If Dsc <> "" Then Dsc &= " And "
                     Dsc &= "Youth Support Worker"
                 End If
-                If (TeacherID_EWCRegistrationCategory And EWCRegistrationCategoryEnum.IndependentSchoolLearningSupportWorker) <> 0 Then
+                If (TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.IndependentSchoolLearningSupportWorker) <> 0 Then
                     If Dsc <> "" Then Dsc &= " And "
                     Dsc &= "Independent School Learning Support Worker"
                 End If
-                If (TeacherID_EWCRegistrationCategory And EWCRegistrationCategoryEnum.WorkBasedLearningPractitioner) <> 0 Then
+                If (TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.WorkBasedLearningPractitioner) <> 0 Then
                     If Dsc <> "" Then Dsc &= " And "
                     Dsc &= "Work Based Learning Practitioner"
                 End If
-                If (TeacherID_EWCRegistrationCategory And EWCRegistrationCategoryEnum.FETeacher) <> 0 Then
+                If (TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.FETeacher) <> 0 Then
                     If Dsc <> "" Then Dsc &= " And "
                     Dsc &= "FE Teacher"
                 End If

@@ -2,6 +2,10 @@
 ' beside them: the entry of the lookup list, or the loaded entry, whose ID is the key.
 Partial Public Class DLAdjustmentViewModel
 
+    Private m_ServiceType_ServiceTypeLK As LKServiceTypeViewModel
+
+    Private m_DiscountCodeID_DiscountCodeLK As LKDiscountCodeViewModel
+
     Private m_ActivityRate_ActivityRateLK As LKActivityRateViewModel
 
     Private m_Bursary1_BursaryLK As LKBursaryViewModel

@@ -2,6 +2,12 @@
 ' beside them: the entry of the lookup list, or the loaded entry, whose ID is the key.
 Partial Public Class EventDelegateViewModel
 
+    Private m_DiscountCodeID_DiscountCodeLK As LKDiscountCodeViewModel
+
+    Private m_VATCode_VATCodeLK As LKVATCodeViewModel
+
+    Private m_Subsidy_SubsidyLK As LKSubsidyViewModel
+
     Private m_Booker_BookerLK As LKBookerViewModel
     Public Property Booker_BookerLK As LKBookerViewModel
         Get

@@ -2,6 +2,8 @@
 ' beside them: the entry of the lookup list, or the loaded entry, whose ID is the key.
 Partial Public Class HireViewModel
 
+    Private m_VATCode_VATCodeLK As LKVATCodeViewModel
+
     Private m_AcademicYear_AcademicYearLK As LKAcademicYearViewModel
 
     Private m_ActivityRate_ActivityRateLK As LKActivityRateViewModel

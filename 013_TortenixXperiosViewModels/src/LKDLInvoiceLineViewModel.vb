@@ -1729,6 +1729,66 @@ Public Class LKDLInvoiceLineViewModel
 #End Region
 
 
+    Public ReadOnly Property SiblingDiscountType As String
+        Get
+            If Bootstrapper.IsDesignMode Then Return ""
+            If LKDLInvoiceLineModel Is Nothing Then Return ""
+            Return LKDLInvoiceLineModel.SiblingDiscountType
+        End Get
+    End Property
+
+    Public ReadOnly Property SiblingDiscountValue As Single
+        Get
+            If Bootstrapper.IsDesignMode Then Return 1
+            If LKDLInvoiceLineModel Is Nothing Then Return 1
+            Return LKDLInvoiceLineModel.SiblingDiscountValue
+        End Get
+    End Property
+
+    Public ReadOnly Property MultiDiscountType As String
+        Get
+            If Bootstrapper.IsDesignMode Then Return ""
+            If LKDLInvoiceLineModel Is Nothing Then Return ""
+            Return LKDLInvoiceLineModel.MultiDiscountType
+        End Get
+    End Property
+
+    Public ReadOnly Property MultiDiscountValue As Single
+        Get
+            If Bootstrapper.IsDesignMode Then Return 1
+            If LKDLInvoiceLineModel Is Nothing Then Return 1
+            Return LKDLInvoiceLineModel.MultiDiscountValue
+        End Get
+    End Property
+
+    Public ReadOnly Property UnitCharge As Decimal
+        Get
+            If Bootstrapper.IsDesignMode Then Return 1
+            If LKDLInvoiceLineModel Is Nothing Then Return 1
+            Return LKDLInvoiceLineModel.UnitCharge
+        End Get
+    End Property
+
+    Public ReadOnly Property PaidValue As Decimal
+        Get
+            If Bootstrapper.IsDesignMode Then Return 1
+            If LKDLInvoiceLineModel Is Nothing Then Return 1
+            Return LKDLInvoiceLineModel.PaidValue
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' The lookup of the given invoice line, read from the server; Nothing when no line is given
+    ''' or the lookup fails.
+    ''' </summary>
+    Public Shared Async Function Current(ID As Guid?) As Task(Of LKDLInvoiceLineViewModel)
+        If ID.HasValue = False Then Return Nothing
+        Dim LKViewModel As New LKDLInvoiceLineViewModel
+        Dim crResult = Await LKViewModel.EnsureItemLoadedAsync(ID.Value)
+        If Not crResult.Success Then Return Nothing
+        Return LKViewModel
+    End Function
+
     ''' <summary>
     ''' Loads the line only while no model is held. Once a model is set, later calls return an empty
     ''' ServerReplyContext without contacting the server, even when ID names a different line.

@@ -13,7 +13,7 @@ Public Class LKIssueClassificationViewModel
             Return CType(LKBaseModel, LKIssueClassificationModel)
         End Get
         Set(value As LKIssueClassificationModel)
-            LKBaseModel = CType(value, LKBaseModel)
+            LKBaseModel = value
             RaisePropertyChanged("LKIssueClassificationModel")
         End Set
     End Property

@@ -98,7 +98,7 @@ Partial Public Class ProspectusItemViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' Empty values are hidden only in view mode (FilteredListItemMode.Show); in
                     ' every other mode the field stays visible even when it is empty.
-                    If Me.ViewMode = FilteredListItemMode.Show Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Show Then
                         ' In Visual Basic, = treats Nothing as equal to "", so a missing lookup
                         ' and an empty text both hide the field.
                         If ServiceType_ServiceTypeFullDsc = "" Then Return False ' EMPTY STRING
@@ -177,7 +177,7 @@ Partial Public Class ProspectusItemViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = FilteredListItemMode.Show Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Show Then
                         ' IsNothing is True only for a Guid? without a value, which also covers a
                         ' missing lookup; any Guid that is set keeps the field visible.
                         If IsNothing(ServiceType_Department) Then Return False ' EMPTY STRING / EMPTY GUID
@@ -218,7 +218,7 @@ Partial Public Class ProspectusItemViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = FilteredListItemMode.Show Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Show Then
                         ' As with the full description, Nothing and "" both hide the URL, but only
                         ' in view mode.
                         If ServiceType_TermsAndConditionsURL = "" Then Return False ' EMPTY STRING
@@ -259,7 +259,7 @@ Partial Public Class ProspectusItemViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = FilteredListItemMode.Show Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Show Then
                         ' Nothing or "" hides the terms in view mode; in other modes the field is
                         ' always shown.
                         If ServiceType_TermsAndConditions = "" Then Return False ' EMPTY STRING
@@ -300,7 +300,7 @@ Partial Public Class ProspectusItemViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = FilteredListItemMode.Show Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Show Then
                         ' Nothing or "" hides the sender address in view mode only.
                         If ServiceType_FromEmail = "" Then Return False ' EMPTY STRING
                     End If
@@ -340,7 +340,7 @@ Partial Public Class ProspectusItemViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = FilteredListItemMode.Show Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Show Then
                         ' Nothing or "" hides the reply address in view mode only.
                         If ServiceType_ReplyEmail = "" Then Return False ' EMPTY STRING
                     End If
@@ -380,7 +380,7 @@ Partial Public Class ProspectusItemViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = FilteredListItemMode.Show Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Show Then
                         ' Nothing or "" hides the phone number in view mode only.
                         If ServiceType_EnquiryTelNo = "" Then Return False ' EMPTY STRING
                     End If
@@ -495,7 +495,7 @@ Partial Public Class ProspectusItemViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = FilteredListItemMode.Show Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Show Then
                         ' Nothing or "" hides the offer period text in view mode only.
                         If ServiceType_OfferOpenPeriodText = "" Then Return False ' EMPTY STRING
                     End If
@@ -609,7 +609,7 @@ Partial Public Class ProspectusItemViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = FilteredListItemMode.Show Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Show Then
                         ' Nothing or "" hides the invite period text in view mode only.
                         If ServiceType_InviteOpenPeriodText = "" Then Return False ' EMPTY STRING
                     End If
@@ -686,7 +686,7 @@ Partial Public Class ProspectusItemViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = FilteredListItemMode.Show Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Show Then
                         ' Only a Manager without a value hides the field in view mode; any Guid
                         ' that is set keeps it shown.
                         If IsNothing(ServiceType_Manager) Then Return False ' EMPTY STRING / EMPTY GUID
@@ -727,7 +727,7 @@ Partial Public Class ProspectusItemViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = FilteredListItemMode.Show Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Show Then
                         ' Only an AssistantManager without a value hides the field in view mode;
                         ' any Guid that is set keeps it shown.
                         If IsNothing(ServiceType_AssistantManager) Then Return False ' EMPTY STRING / EMPTY GUID
@@ -793,7 +793,7 @@ Partial Public Class ProspectusItemViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = FilteredListItemMode.Show Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Show Then
                         ' Individual counts as the empty value here: in view mode the field is
                         ' shown only when the booking type is anything other than Individual.
                         If ServiceType_BookingType = BookingTypeEnum.Individual Then Return False

@@ -25,7 +25,7 @@ Partial Public Class PurchaseViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' Only the Read view mode applies the empty-value rule. Every other value of
                     ' ViewMode falls through to the branch that shows the field.
-                    If ViewMode = TortenixViewAutoType.Read Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Read Then
                         If Term4InvoiceLineID_Subsidy Is Nothing Then
                             Return False
                         Else
@@ -99,7 +99,7 @@ Partial Public Class PurchaseViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
-                    If ViewMode = TortenixViewAutoType.Read Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Read Then
                         ' Only an exact zero hides the amount, so negative amounts still show in
                         ' Read mode. Decimal equality ignores scale, so a stored 0.00 hides just
                         ' as 0 does.
@@ -152,7 +152,7 @@ Partial Public Class PurchaseViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = TortenixViewAutoType.Read Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Read Then
                         ' For Guid fields the Read-mode rule is Is Nothing, not a comparison with
                         ' any particular Guid, so every non-Nothing value shows.
                         If Term4InvoiceLineID_SubsidyTransLineID Is Nothing Then
@@ -203,7 +203,7 @@ Partial Public Class PurchaseViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = TortenixViewAutoType.Read Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Read Then
                         If Term4InvoiceLineID_Bursary1 Is Nothing Then
                             Return False
                         Else
@@ -252,7 +252,7 @@ Partial Public Class PurchaseViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = TortenixViewAutoType.Read Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Read Then
                         If Term4InvoiceLineID_Bursary2 Is Nothing Then
                             Return False
                         Else
@@ -311,7 +311,7 @@ Partial Public Class PurchaseViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = TortenixViewAutoType.Read Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Read Then
                         If Term4InvoiceLineID_Bursary1Amt = 0 Then
                             Return False
                         Else
@@ -366,7 +366,7 @@ Partial Public Class PurchaseViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = TortenixViewAutoType.Read Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Read Then
                         If Term4InvoiceLineID_Bursary2Amt = 0 Then
                             Return False
                         Else
@@ -415,7 +415,7 @@ Partial Public Class PurchaseViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = TortenixViewAutoType.Read Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Read Then
                         If Term4InvoiceLineID_Remission Is Nothing Then
                             Return False
                         Else
@@ -470,7 +470,7 @@ Partial Public Class PurchaseViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = TortenixViewAutoType.Read Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Read Then
                         If Term4InvoiceLineID_RemissionAmt = 0 Then
                             Return False
                         Else
@@ -519,7 +519,7 @@ Partial Public Class PurchaseViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = TortenixViewAutoType.Read Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Read Then
                         If Term4InvoiceLineID_DiscountCodeID Is Nothing Then
                             Return False
                         Else
@@ -574,7 +574,7 @@ Partial Public Class PurchaseViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = TortenixViewAutoType.Read Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Read Then
                         If Term4InvoiceLineID_DiscountCodeAmt = 0 Then
                             Return False
                         Else
@@ -628,7 +628,7 @@ Partial Public Class PurchaseViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = TortenixViewAutoType.Read Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Read Then
                         ' Visual Basic's = on strings treats Nothing as equal to "", so in Read
                         ' mode this hides the description both when it is empty and when the
                         ' linked line or column gives Nothing. A value of only spaces is not equal
@@ -691,7 +691,7 @@ Partial Public Class PurchaseViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = TortenixViewAutoType.Read Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Read Then
                         If Term4InvoiceLineID_SiblingDiscount = 0 Then
                             Return False
                         Else
@@ -746,7 +746,7 @@ Partial Public Class PurchaseViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = TortenixViewAutoType.Read Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Read Then
                         If Term4InvoiceLineID_MultiDiscount = 0 Then
                             Return False
                         Else
@@ -805,7 +805,7 @@ Partial Public Class PurchaseViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = TortenixViewAutoType.Read Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Read Then
                         If Term4InvoiceLineID_Discount = 0 Then
                             Return False
                         Else
@@ -864,7 +864,7 @@ Partial Public Class PurchaseViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = TortenixViewAutoType.Read Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Read Then
                         If Term4InvoiceLineID_DeliveryCharge = 0 Then
                             Return False
                         Else
@@ -923,7 +923,7 @@ Partial Public Class PurchaseViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = TortenixViewAutoType.Read Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Read Then
                         If Term4InvoiceLineID_GoodsValue = 0 Then
                             Return False
                         Else

@@ -39,7 +39,7 @@ Partial Public Class RemissionEvidenceViewModel
                     ' Only Create mode looks at the value. In every other mode the field shows
                     ' even when it is empty.
                     Select Case ViewMode
-                        Case ModelState.Create
+                        Case TortenixCoreEnums.ViewModeEnum.Create
                             If GroupMemberID_Booker Is Nothing Then Return False
                             Return True
                         Case Else
@@ -90,7 +90,7 @@ Partial Public Class RemissionEvidenceViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case ModelState.Create
+                        Case TortenixCoreEnums.ViewModeEnum.Create
                             If GroupMemberID_LeaveRequestNotificationDate Is Nothing Then Return False
                             Return True
                         Case Else
@@ -132,7 +132,7 @@ Partial Public Class RemissionEvidenceViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case ModelState.Create
+                        Case TortenixCoreEnums.ViewModeEnum.Create
                             If GroupMemberID_LeaveRequestDate Is Nothing Then Return False
                             Return True
                         Case Else
@@ -173,7 +173,7 @@ Partial Public Class RemissionEvidenceViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case ModelState.Create
+                        Case TortenixCoreEnums.ViewModeEnum.Create
                             ' VB string equality treats Nothing and "" as equal. A member record
                             ' that is not loaded, a null column and an empty string all hide the
                             ' field in Create mode. Whitespace-only text is not equal to "" and
@@ -209,7 +209,7 @@ Partial Public Class RemissionEvidenceViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case ModelState.Create
+                        Case TortenixCoreEnums.ViewModeEnum.Create
                             ' Nothing and "" both count as empty here, as for LeaveRequestInfo.
                             If GroupMemberID_LeaveReasonInfo = "" Then Return False
                             Return True
@@ -245,7 +245,7 @@ Partial Public Class RemissionEvidenceViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case ModelState.Create
+                        Case TortenixCoreEnums.ViewModeEnum.Create
                             If GroupMemberID_LeaveReason Is Nothing Then Return False
                             Return True
                         Case Else
@@ -289,7 +289,7 @@ Partial Public Class RemissionEvidenceViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case ModelState.Create
+                        Case TortenixCoreEnums.ViewModeEnum.Create
                             ' A Date compared with Nothing is compared with Date.MinValue. Only
                             ' that exact value counts as empty here, and any other stored date
                             ' makes the field visible in Create mode.
@@ -324,7 +324,7 @@ Partial Public Class RemissionEvidenceViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case ModelState.Create
+                        Case TortenixCoreEnums.ViewModeEnum.Create
                             ' Nothing and "" both count as empty, so an application without a
                             ' reference hides the field in Create mode.
                             If GroupMemberID_ApplicationRef = "" Then Return False
@@ -359,7 +359,7 @@ Partial Public Class RemissionEvidenceViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case ModelState.Create
+                        Case TortenixCoreEnums.ViewModeEnum.Create
                             If GroupMemberID_AdditionalInformationForm Is Nothing Then Return False
                             Return True
                         Case Else
@@ -405,7 +405,7 @@ Partial Public Class RemissionEvidenceViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case ModelState.Create
+                        Case TortenixCoreEnums.ViewModeEnum.Create
                             ' Nothing and "" both count as empty. Unformatted XML text that is not
                             ' empty keeps the field visible.
                             If GroupMemberID_AdditionalInformationXML = "" Then Return False
@@ -440,7 +440,7 @@ Partial Public Class RemissionEvidenceViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case ModelState.Create
+                        Case TortenixCoreEnums.ViewModeEnum.Create
                             If GroupMemberID_AuditionApplicant Is Nothing Then Return False
                             Return True
                         Case Else
@@ -473,7 +473,7 @@ Partial Public Class RemissionEvidenceViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case ModelState.Create
+                        Case TortenixCoreEnums.ViewModeEnum.Create
                             If GroupMemberID_Debtor Is Nothing Then Return False
                             Return True
                         Case Else
@@ -506,7 +506,7 @@ Partial Public Class RemissionEvidenceViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case ModelState.Create
+                        Case TortenixCoreEnums.ViewModeEnum.Create
                             If GroupMemberID_ActivityRate Is Nothing Then Return False
                             Return True
                         Case Else
@@ -539,7 +539,7 @@ Partial Public Class RemissionEvidenceViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case ModelState.Create
+                        Case TortenixCoreEnums.ViewModeEnum.Create
                             If GroupMemberID_Bursary1 Is Nothing Then Return False
                             Return True
                         Case Else
@@ -572,7 +572,7 @@ Partial Public Class RemissionEvidenceViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case ModelState.Create
+                        Case TortenixCoreEnums.ViewModeEnum.Create
                             If GroupMemberID_Bursary2 Is Nothing Then Return False
                             Return True
                         Case Else
@@ -618,7 +618,7 @@ Partial Public Class RemissionEvidenceViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case ModelState.Create
+                        Case TortenixCoreEnums.ViewModeEnum.Create
                             ' Comparing a Decimal with Nothing compares it with zero. In Create
                             ' mode an amount of 0 hides the field and 0.01 shows it, so a real
                             ' zero bursary looks the same as no amount.
@@ -662,7 +662,7 @@ Partial Public Class RemissionEvidenceViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case ModelState.Create
+                        Case TortenixCoreEnums.ViewModeEnum.Create
                             ' Same zero test as Bursary1Amt. In Create mode 0 hides the field, and
                             ' any non-zero amount, negative included, shows it.
                             If GroupMemberID_Bursary2Amt = Nothing Then Return False

@@ -112,7 +112,7 @@ Partial Public Class ResourceAssignmentViewModel
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    <VSEditor("tblContact", "ContactName", MaxLength = 100)>
+    <VSEditor("tblContact", "ContactName", MaxLength:=100)>
     Public ReadOnly Property ContactID_ContactName As String
         Get
             ' Design mode returns a fixed, non-empty placeholder, so the designer has text to show
@@ -251,7 +251,7 @@ Partial Public Class ResourceAssignmentViewModel
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    <VSEditor("tblContact", "Title", MaxLength = 10)>
+    <VSEditor("tblContact", "Title", MaxLength:=10)>
     Public ReadOnly Property ContactID_Title As String
         Get
             If (Bootstrapper.IsDesignMode) = True Then
@@ -312,7 +312,7 @@ Partial Public Class ResourceAssignmentViewModel
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    <VSEditor("tblContact", "FirstName", MaxLength = 30)>
+    <VSEditor("tblContact", "FirstName", MaxLength:=30)>
     Public ReadOnly Property ContactID_FirstName As String
         Get
             If (Bootstrapper.IsDesignMode) = True Then
@@ -372,7 +372,7 @@ Partial Public Class ResourceAssignmentViewModel
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    <VSEditor("tblContact", "MiddleName", MaxLength = 30)>
+    <VSEditor("tblContact", "MiddleName", MaxLength:=30)>
     Public ReadOnly Property ContactID_MiddleName As String
         Get
             If (Bootstrapper.IsDesignMode) = True Then
@@ -432,7 +432,7 @@ Partial Public Class ResourceAssignmentViewModel
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    <VSEditor("tblContact", "LastName", MaxLength = 30)>
+    <VSEditor("tblContact", "LastName", MaxLength:=30)>
     Public ReadOnly Property ContactID_LastName As String
         Get
             If (Bootstrapper.IsDesignMode) = True Then
@@ -492,7 +492,7 @@ Partial Public Class ResourceAssignmentViewModel
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    <VSEditor("tblContact", "KnownAs", MaxLength = 100)>
+    <VSEditor("tblContact", "KnownAs", MaxLength:=100)>
     Public ReadOnly Property ContactID_KnownAs As String
         Get
             If (Bootstrapper.IsDesignMode) = True Then
@@ -553,7 +553,7 @@ Partial Public Class ResourceAssignmentViewModel
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    <VSEditor("tblContact", "Email", MaxLength = 100)>
+    <VSEditor("tblContact", "Email", MaxLength:=100)>
     Public ReadOnly Property ContactID_Email As String
         Get
             If (Bootstrapper.IsDesignMode) = True Then
@@ -614,7 +614,7 @@ Partial Public Class ResourceAssignmentViewModel
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    <VSEditor("tblContact", "WorkEmail", MaxLength = 100)>
+    <VSEditor("tblContact", "WorkEmail", MaxLength:=100)>
     Public ReadOnly Property ContactID_WorkEmail As String
         Get
             If (Bootstrapper.IsDesignMode) = True Then
@@ -674,7 +674,7 @@ Partial Public Class ResourceAssignmentViewModel
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    <VSEditor("tblContact", "WebSiteURL", MaxLength = 256)>
+    <VSEditor("tblContact", "WebSiteURL", MaxLength:=256)>
     Public ReadOnly Property ContactID_WebSiteURL As String
         Get
             If (Bootstrapper.IsDesignMode) = True Then
@@ -734,7 +734,7 @@ Partial Public Class ResourceAssignmentViewModel
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    <VSEditor("tblContact", "LandLine1", MaxLength = 20)>
+    <VSEditor("tblContact", "LandLine1", MaxLength:=20)>
     Public ReadOnly Property ContactID_LandLine1 As String
         Get
             If (Bootstrapper.IsDesignMode) = True Then
@@ -794,7 +794,7 @@ Partial Public Class ResourceAssignmentViewModel
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    <VSEditor("tblContact", "LandLine2", MaxLength = 20)>
+    <VSEditor("tblContact", "LandLine2", MaxLength:=20)>
     Public ReadOnly Property ContactID_LandLine2 As String
         Get
             If (Bootstrapper.IsDesignMode) = True Then
@@ -853,7 +853,7 @@ Partial Public Class ResourceAssignmentViewModel
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    <VSEditor("tblContact", "Mobile1", MaxLength = 20)>
+    <VSEditor("tblContact", "Mobile1", MaxLength:=20)>
     Public ReadOnly Property ContactID_Mobile1 As String
         Get
             If (Bootstrapper.IsDesignMode) = True Then
@@ -913,7 +913,7 @@ Partial Public Class ResourceAssignmentViewModel
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    <VSEditor("tblContact", "Mobile2", MaxLength = 20)>
+    <VSEditor("tblContact", "Mobile2", MaxLength:=20)>
     Public ReadOnly Property ContactID_Mobile2 As String
         Get
             If (Bootstrapper.IsDesignMode) = True Then
@@ -972,7 +972,7 @@ Partial Public Class ResourceAssignmentViewModel
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    <VSEditor("tblContact", "AddressLine1", MaxLength = 50)>
+    <VSEditor("tblContact", "AddressLine1", MaxLength:=50)>
     Public ReadOnly Property ContactID_AddressLine1 As String
         Get
             If (Bootstrapper.IsDesignMode) = True Then
@@ -1032,7 +1032,7 @@ Partial Public Class ResourceAssignmentViewModel
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    <VSEditor("tblContact", "AddressLine2", MaxLength = 50)>
+    <VSEditor("tblContact", "AddressLine2", MaxLength:=50)>
     Public ReadOnly Property ContactID_AddressLine2 As String
         Get
             If (Bootstrapper.IsDesignMode) = True Then
@@ -1091,7 +1091,7 @@ Partial Public Class ResourceAssignmentViewModel
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    <VSEditor("tblContact", "Town", MaxLength = 50)>
+    <VSEditor("tblContact", "Town", MaxLength:=50)>
     Public ReadOnly Property ContactID_Town As String
         Get
             If (Bootstrapper.IsDesignMode) = True Then
@@ -1150,7 +1150,7 @@ Partial Public Class ResourceAssignmentViewModel
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    <VSEditor("tblContact", "County", MaxLength = 50)>
+    <VSEditor("tblContact", "County", MaxLength:=50)>
     Public ReadOnly Property ContactID_County As String
         Get
             If (Bootstrapper.IsDesignMode) = True Then
@@ -1210,7 +1210,7 @@ Partial Public Class ResourceAssignmentViewModel
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    <VSEditor("tblContact", "PostCode", MaxLength = 10)>
+    <VSEditor("tblContact", "PostCode", MaxLength:=10)>
     Public ReadOnly Property ContactID_PostCode As String
         Get
             If (Bootstrapper.IsDesignMode) = True Then
@@ -1270,7 +1270,7 @@ Partial Public Class ResourceAssignmentViewModel
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    <VSEditor("tblContact", "CountryCode", MaxLength = 3)>
+    <VSEditor("tblContact", "CountryCode", MaxLength:=3)>
     Public ReadOnly Property ContactID_CountryCode As String
         Get
             If (Bootstrapper.IsDesignMode) = True Then

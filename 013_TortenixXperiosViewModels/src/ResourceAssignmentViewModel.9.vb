@@ -104,7 +104,7 @@ Partial Public Class ResourceAssignmentViewModel
                     ' Content decides visibility only here. When no user rule applies and the view
                     ' is a ModifiedCopy, a zero value is hidden. In any other view mode the field
                     ' shows. An explicit Show from user code wins even over a zero.
-                    If ViewMode = View.enumXperiosViewMode.ModifiedCopy Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.ModifiedCopy Then
                         If ResourceID_OriginalValue = 0 Then
                             Return False
                         End If
@@ -146,7 +146,7 @@ Partial Public Class ResourceAssignmentViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = View.enumXperiosViewMode.ModifiedCopy Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.ModifiedCopy Then
                         ' VB string equality treats Nothing as equal to "". This check therefore
                         ' hides the supplier both when the text is blank and when no resource is
                         ' loaded, because the getter returns Nothing in that case.
@@ -193,7 +193,7 @@ Partial Public Class ResourceAssignmentViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = View.enumXperiosViewMode.ModifiedCopy Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.ModifiedCopy Then
                         If ResourceID_OrderNo = "" Then
                             Return False
                         End If
@@ -235,7 +235,7 @@ Partial Public Class ResourceAssignmentViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = View.enumXperiosViewMode.ModifiedCopy Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.ModifiedCopy Then
                         If ResourceID_SuppliersInvoiceNo = "" Then
                             Return False
                         End If
@@ -289,7 +289,7 @@ Partial Public Class ResourceAssignmentViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = View.enumXperiosViewMode.ModifiedCopy Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.ModifiedCopy Then
                         ' Zero hides the insurance value only under Notspecified in a ModifiedCopy
                         ' view. Hide and Show from user code ignore the amount.
                         If ResourceID_InsuranceValue = 0 Then
@@ -333,7 +333,7 @@ Partial Public Class ResourceAssignmentViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = View.enumXperiosViewMode.ModifiedCopy Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.ModifiedCopy Then
                         If ResourceID_InsuranceRef = "" Then
                             Return False
                         End If
@@ -373,7 +373,7 @@ Partial Public Class ResourceAssignmentViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = View.enumXperiosViewMode.ModifiedCopy Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.ModifiedCopy Then
                         ' A null owner and an empty owner both match "" here and hide the field in
                         ' a ModifiedCopy.
                         If ResourceID_Owner = "" Then
@@ -415,7 +415,7 @@ Partial Public Class ResourceAssignmentViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = View.enumXperiosViewMode.ModifiedCopy Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.ModifiedCopy Then
                         ' A null variation and a blank variation both match "" here and are hidden
                         ' in a ModifiedCopy.
                         If ResourceID_Variation = "" Then
@@ -477,7 +477,7 @@ Partial Public Class ResourceAssignmentViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = View.enumXperiosViewMode.ModifiedCopy Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.ModifiedCopy Then
                         ' HasValue is False both for an empty date column and when no resource is
                         ' loaded. Either case hides the field in a ModifiedCopy.
                         If ResourceID_DateLastTested.HasValue = False Then
@@ -535,7 +535,7 @@ Partial Public Class ResourceAssignmentViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = View.enumXperiosViewMode.ModifiedCopy Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.ModifiedCopy Then
                         ' Hidden in a ModifiedCopy when there is no stock-take date or no resource
                         ' is loaded.
                         If ResourceID_DateLastStockTake.HasValue = False Then
@@ -579,7 +579,7 @@ Partial Public Class ResourceAssignmentViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = View.enumXperiosViewMode.ModifiedCopy Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.ModifiedCopy Then
                     End If
                     ' Under Notspecified the resource group is shown in every view mode; no
                     ' emptiness rule applies to it.
@@ -620,7 +620,7 @@ Partial Public Class ResourceAssignmentViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = View.enumXperiosViewMode.ModifiedCopy Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.ModifiedCopy Then
                         ' A null resource type, whether unset or because no resource is loaded,
                         ' hides the field in a ModifiedCopy.
                         If ResourceID_ResourceType.HasValue = False Then
@@ -662,7 +662,7 @@ Partial Public Class ResourceAssignmentViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = View.enumXperiosViewMode.ModifiedCopy Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.ModifiedCopy Then
                         ' A null location, whether unset or because no resource is loaded, hides
                         ' the field in a ModifiedCopy.
                         If ResourceID_ResourceLocation.HasValue = False Then
@@ -704,7 +704,7 @@ Partial Public Class ResourceAssignmentViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = View.enumXperiosViewMode.ModifiedCopy Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.ModifiedCopy Then
                         ' A null section and a blank section both match "" and are hidden in a
                         ' ModifiedCopy.
                         If ResourceID_LocationSection = "" Then
@@ -746,7 +746,7 @@ Partial Public Class ResourceAssignmentViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = View.enumXperiosViewMode.ModifiedCopy Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.ModifiedCopy Then
                         ' A null teacher, whether unassigned or because no resource is loaded,
                         ' hides the field in a ModifiedCopy.
                         If ResourceID_TeacherID.HasValue = False Then
@@ -788,7 +788,7 @@ Partial Public Class ResourceAssignmentViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = View.enumXperiosViewMode.ModifiedCopy Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.ModifiedCopy Then
                         ' A null school, whether unassigned or because no resource is loaded,
                         ' hides the field in a ModifiedCopy.
                         If ResourceID_SchoolID.HasValue = False Then
@@ -832,7 +832,7 @@ Partial Public Class ResourceAssignmentViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = View.enumXperiosViewMode.ModifiedCopy Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.ModifiedCopy Then
                         ' A stored quantity of zero is hidden in a ModifiedCopy, the same as a
                         ' missing resource.
                         If ResourceID_Quantity = 0 Then
@@ -876,7 +876,7 @@ Partial Public Class ResourceAssignmentViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = View.enumXperiosViewMode.ModifiedCopy Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.ModifiedCopy Then
                         ' Zero items out is hidden in a ModifiedCopy even when the resource
                         ' exists.
                         If ResourceID_QuantityOut = 0 Then

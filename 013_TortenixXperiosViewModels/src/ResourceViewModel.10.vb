@@ -251,7 +251,7 @@ Partial Public Class ResourceViewModel
           ' lists only filled dates. Every other mode shows the field whether it has a value or
           ' not.
           Select Case Me.ViewMode
-            Case Workflow.enumWorkflowMode.View
+            Case TortenixCoreEnums.ViewModeEnum.View
               If Me.TeacherID_SafeguardingTraining Is Nothing Then
                 Return False
               Else
@@ -312,7 +312,7 @@ Partial Public Class ResourceViewModel
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
           Select Case Me.ViewMode
-            Case Workflow.enumWorkflowMode.View
+            Case TortenixCoreEnums.ViewModeEnum.View
               ' Same View-mode rule as SafeguardingTraining: no observation date, no field. In
               ' edit-type modes the field shows empty.
               If Me.TeacherID_LastObservation Is Nothing Then
@@ -365,7 +365,7 @@ Partial Public Class ResourceViewModel
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
           Select Case Me.ViewMode
-            Case Workflow.enumWorkflowMode.View
+            Case TortenixCoreEnums.ViewModeEnum.View
               ' In Visual Basic, = against "" treats Nothing as equal to "". So a missing teacher
               ' record and an empty NINumber both hide the field in View mode. A string of spaces
               ' is not equal to "", so it still shows.
@@ -417,7 +417,7 @@ Partial Public Class ResourceViewModel
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
           Select Case Me.ViewMode
-            Case Workflow.enumWorkflowMode.View
+            Case TortenixCoreEnums.ViewModeEnum.View
               ' Only Nothing hides the JobRole field in View mode. Any Guid that has a value
               ' counts as filled and shows the field.
               If Me.TeacherID_JobRole Is Nothing Then
@@ -480,7 +480,7 @@ Partial Public Class ResourceViewModel
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
           Select Case Me.ViewMode
-            Case Workflow.enumWorkflowMode.View
+            Case TortenixCoreEnums.ViewModeEnum.View
               ' Same View-mode rule: the field hides only when LastObservation1 is Nothing.
               If Me.TeacherID_LastObservation1 Is Nothing Then
                 Return False
@@ -530,7 +530,7 @@ Partial Public Class ResourceViewModel
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
           Select Case Me.ViewMode
-            Case Workflow.enumWorkflowMode.View
+            Case TortenixCoreEnums.ViewModeEnum.View
               ' Nothing and "" both hide the notes in View mode, as with NINumber.
               If Me.TeacherID_SafeguardingNotes = "" Then
                 Return False
@@ -578,7 +578,7 @@ Partial Public Class ResourceViewModel
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
           Select Case Me.ViewMode
-            Case Workflow.enumWorkflowMode.View
+            Case TortenixCoreEnums.ViewModeEnum.View
               ' Nothing and "" both hide the observation notes in View mode. Whitespace-only notes
               ' still show.
               If Me.TeacherID_ObservationNotes = "" Then
@@ -642,7 +642,7 @@ Partial Public Class ResourceViewModel
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
           Select Case Me.ViewMode
-            Case Workflow.enumWorkflowMode.View
+            Case TortenixCoreEnums.ViewModeEnum.View
               ' Same View-mode rule: a missing PLIExpires date hides the field only in View mode.
               If Me.TeacherID_PLIExpires Is Nothing Then
                 Return False
@@ -691,7 +691,7 @@ Partial Public Class ResourceViewModel
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
           Select Case Me.ViewMode
-            Case Workflow.enumWorkflowMode.View
+            Case TortenixCoreEnums.ViewModeEnum.View
               ' Nothing and "" both hide the PLI notes in View mode.
               If Me.TeacherID_PLINotes = "" Then
                 Return False
@@ -739,7 +739,7 @@ Partial Public Class ResourceViewModel
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
           Select Case Me.ViewMode
-            Case Workflow.enumWorkflowMode.View
+            Case TortenixCoreEnums.ViewModeEnum.View
               ' Nothing and "" both hide the contact name in View mode.
               If Me.TeacherID_EmergencyContactName = "" Then
                 Return False
@@ -787,7 +787,7 @@ Partial Public Class ResourceViewModel
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
           Select Case Me.ViewMode
-            Case Workflow.enumWorkflowMode.View
+            Case TortenixCoreEnums.ViewModeEnum.View
               ' Nothing and "" both hide the telephone number in View mode.
               If Me.TeacherID_EmergencyContactTelNo = "" Then
                 Return False
@@ -835,7 +835,7 @@ Partial Public Class ResourceViewModel
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
           Select Case Me.ViewMode
-            Case Workflow.enumWorkflowMode.View
+            Case TortenixCoreEnums.ViewModeEnum.View
               ' Nothing and "" both hide the contact email in View mode.
               If Me.TeacherID_EmergencyContactEmail = "" Then
                 Return False
@@ -875,7 +875,7 @@ Partial Public Class ResourceViewModel
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
           Select Case Me.ViewMode
-            Case Workflow.enumWorkflowMode.View
+            Case TortenixCoreEnums.ViewModeEnum.View
             ' Both ViewMode branches are empty, so the mode has no effect here. With no user rule,
             ' the Archive field shows in every mode. The other fields differ: they hide in View
             ' mode when their value is empty.
@@ -923,7 +923,7 @@ Partial Public Class ResourceViewModel
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
           Select Case Me.ViewMode
-            Case Workflow.enumWorkflowMode.View
+            Case TortenixCoreEnums.ViewModeEnum.View
               ' Nothing and "" both hide the title in View mode, including when the whole teacher
               ' lookup is Nothing.
               If Me.TeacherID_Title = "" Then

@@ -140,4 +140,15 @@ Partial Public Class ResourceViewModel
         End Set
     End Property
 
+    ''' <summary>
+    ''' A resource has no category of its own: its category is its resource group's
+    ''' (ResourceGroup_ResourceCategory), looked up in ResourceCategoryLK.
+    ''' </summary>
+    Public ReadOnly Property ResourceCategory_ResourceCategoryLK As LKResourceCategoryViewModel
+        Get
+            If ResourceCategoryLK Is Nothing OrElse ResourceGroup_ResourceGroupLK Is Nothing Then Return Nothing
+            Return ResourceCategoryLK.FirstOrDefault(Function(x) x.ID = ResourceGroup_ResourceCategory)
+        End Get
+    End Property
+
 End Class

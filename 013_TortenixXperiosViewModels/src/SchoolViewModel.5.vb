@@ -19,7 +19,7 @@ Partial Public Class SchoolViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Controls.APPCardViewMode.Normal
+                        Case TortenixCoreEnums.ViewModeEnum.Normal
                             ' A Nothing manager area hides the whole block in Normal mode.
                             ' Other view modes show it even when empty so it can still be
                             ' filled in.
@@ -90,7 +90,7 @@ Partial Public Class SchoolViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Controls.APPCardViewMode.Normal
+                        Case TortenixCoreEnums.ViewModeEnum.Normal
                             If Manager_Faculty Is Nothing Then
                                 Return False
                             Else
@@ -148,7 +148,7 @@ Partial Public Class SchoolViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Controls.APPCardViewMode.Normal
+                        Case TortenixCoreEnums.ViewModeEnum.Normal
                             If Manager_LineManager Is Nothing Then
                                 Return False
                             Else
@@ -204,7 +204,7 @@ Partial Public Class SchoolViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Controls.APPCardViewMode.Normal
+                        Case TortenixCoreEnums.ViewModeEnum.Normal
                             ' In Visual Basic, = "" is also True for Nothing, so a missing
                             ' teacher record and an empty qualification both hide the field in
                             ' Normal mode.
@@ -263,7 +263,7 @@ Partial Public Class SchoolViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Controls.APPCardViewMode.Normal
+                        Case TortenixCoreEnums.ViewModeEnum.Normal
                             ' A Nothing or empty biography both count as empty here, so Normal
                             ' mode hides the field in either case.
                             If Manager_BioText = "" Then
@@ -323,7 +323,7 @@ Partial Public Class SchoolViewModel
                     Select Case ViewMode
                         ' A Boolean has no empty state, so Normal mode shows the field whether
                         ' it is True or False.
-                        Case Controls.APPCardViewMode.Normal
+                        Case TortenixCoreEnums.ViewModeEnum.Normal
                             Return True
 
                         Case Else
@@ -376,7 +376,7 @@ Partial Public Class SchoolViewModel
                     Select Case ViewMode
                         ' As with the moderator flag, False is a real value here, so Normal
                         ' mode never hides the field.
-                        Case Controls.APPCardViewMode.Normal
+                        Case TortenixCoreEnums.ViewModeEnum.Normal
                             Return True
 
                         Case Else
@@ -448,7 +448,7 @@ Partial Public Class SchoolViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Controls.APPCardViewMode.Normal
+                        Case TortenixCoreEnums.ViewModeEnum.Normal
                             ' With no date, Normal mode hides the field, which matches the
                             ' empty formatted text.
                             If Manager_DBSCheck Is Nothing Then
@@ -517,7 +517,7 @@ Partial Public Class SchoolViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Controls.APPCardViewMode.Normal
+                        Case TortenixCoreEnums.ViewModeEnum.Normal
                             ' A missing submission date hides the field in Normal mode only.
                             If Manager_DBSCheckSubmit Is Nothing Then
                                 Return False
@@ -573,7 +573,7 @@ Partial Public Class SchoolViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Controls.APPCardViewMode.Normal
+                        Case TortenixCoreEnums.ViewModeEnum.Normal
                             ' A Nothing or empty reference both hide the field in Normal mode.
                             If Manager_DBSCheckRef = "" Then
                                 Return False
@@ -641,7 +641,7 @@ Partial Public Class SchoolViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Controls.APPCardViewMode.Normal
+                        Case TortenixCoreEnums.ViewModeEnum.Normal
                             ' A missing sent date hides the field in Normal mode only.
                             If Manager_DBSFormSentToContactDate Is Nothing Then
                                 Return False
@@ -709,7 +709,7 @@ Partial Public Class SchoolViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Controls.APPCardViewMode.Normal
+                        Case TortenixCoreEnums.ViewModeEnum.Normal
                             ' A missing returned date hides the field in Normal mode only.
                             If Manager_DBSFormReturnedFromContactDate Is Nothing Then
                                 Return False
@@ -765,7 +765,7 @@ Partial Public Class SchoolViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Controls.APPCardViewMode.Normal
+                        Case TortenixCoreEnums.ViewModeEnum.Normal
                             ' A Nothing or empty note both hide the field in Normal mode.
                             If Manager_DBSCheckNotes = "" Then
                                 Return False
@@ -836,7 +836,7 @@ Partial Public Class SchoolViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Controls.APPCardViewMode.Normal
+                        Case TortenixCoreEnums.ViewModeEnum.Normal
                             ' A missing expiry date hides the field in Normal mode only.
                             If Manager_EWCRegistrationExpires Is Nothing Then
                                 Return False
@@ -882,7 +882,7 @@ Partial Public Class SchoolViewModel
             If UserGetFormattedValue("Manager_EWCRegistrationCategory", formatted) = False Then
                 ' The None test is written as a non-zero check, unlike the equality tests
                 ' below, so it fires when any bit it shares with the value is set.
-                If (Manager_EWCRegistrationCategory And APP.Database.Lists._twbl.EWCRegistrationCategory.None) <> 0 Then
+                If (Manager_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.None) <> 0 Then
                     ' The separator goes in only after a first name, so a single flag gives
                     ' its bare name with no leading " And ".
                     If formatted <> "" Then formatted &= " And "
@@ -893,55 +893,55 @@ Partial Public Class SchoolViewModel
                 ' names are joined with " And " in the order of these checks, not in
                 ' flag-value order. For example, SchoolTeacher plus FETeacher gives
                 ' "SchoolTeacher And FE Teacher", and no set flags gives "".
-                If (Manager_EWCRegistrationCategory And APP.Database.Lists._twbl.EWCRegistrationCategory.SchoolTeacher) = APP.Database.Lists._twbl.EWCRegistrationCategory.SchoolTeacher Then
+                If (Manager_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.SchoolTeacher) = TeacherModel.EWCRegistrationCategoryEnum.SchoolTeacher Then
                     If formatted <> "" Then formatted &= " And "
                     formatted &= "SchoolTeacher"
                 End If
-                If (Manager_EWCRegistrationCategory And APP.Database.Lists._twbl.EWCRegistrationCategory.IndependentSpecialPost16InstitutionLearningSupportWorker) = APP.Database.Lists._twbl.EWCRegistrationCategory.IndependentSpecialPost16InstitutionLearningSupportWorker Then
+                If (Manager_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.IndependentSpecialPost16InstitutionLearningSupportWorker) = TeacherModel.EWCRegistrationCategoryEnum.IndependentSpecialPost16InstitutionLearningSupportWorker Then
                     If formatted <> "" Then formatted &= " And "
                     formatted &= "Independent Special Post-16 Institution Learning Support Worker"
                 End If
-                If (Manager_EWCRegistrationCategory And APP.Database.Lists._twbl.EWCRegistrationCategory.YouthWorker) = APP.Database.Lists._twbl.EWCRegistrationCategory.YouthWorker Then
+                If (Manager_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.YouthWorker) = TeacherModel.EWCRegistrationCategoryEnum.YouthWorker Then
                     If formatted <> "" Then formatted &= " And "
                     formatted &= "Youth Worker"
                 End If
-                If (Manager_EWCRegistrationCategory And APP.Database.Lists._twbl.EWCRegistrationCategory.PrincipalandSeniorLeadersinFE) = APP.Database.Lists._twbl.EWCRegistrationCategory.PrincipalandSeniorLeadersinFE Then
+                If (Manager_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.PrincipalandSeniorLeadersinFE) = TeacherModel.EWCRegistrationCategoryEnum.PrincipalandSeniorLeadersinFE Then
                     If formatted <> "" Then formatted &= " And "
                     formatted &= "Principals and senior leaders in further education"
                 End If
-                If (Manager_EWCRegistrationCategory And APP.Database.Lists._twbl.EWCRegistrationCategory.IndependentSchoolTeacher) = APP.Database.Lists._twbl.EWCRegistrationCategory.IndependentSchoolTeacher Then
+                If (Manager_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.IndependentSchoolTeacher) = TeacherModel.EWCRegistrationCategoryEnum.IndependentSchoolTeacher Then
                     If formatted <> "" Then formatted &= " And "
                     formatted &= "IndependantSchoolTeacher"
                 End If
-                If (Manager_EWCRegistrationCategory And APP.Database.Lists._twbl.EWCRegistrationCategory.FELearningSupportWorker) = APP.Database.Lists._twbl.EWCRegistrationCategory.FELearningSupportWorker Then
+                If (Manager_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.FELearningSupportWorker) = TeacherModel.EWCRegistrationCategoryEnum.FELearningSupportWorker Then
                     If formatted <> "" Then formatted &= " And "
                     formatted &= "FE Learning Support Worker"
                 End If
-                If (Manager_EWCRegistrationCategory And APP.Database.Lists._twbl.EWCRegistrationCategory.SchoolLearningSupportWorker) = APP.Database.Lists._twbl.EWCRegistrationCategory.SchoolLearningSupportWorker Then
+                If (Manager_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.SchoolLearningSupportWorker) = TeacherModel.EWCRegistrationCategoryEnum.SchoolLearningSupportWorker Then
                     If formatted <> "" Then formatted &= " And "
                     formatted &= "School Learning Support Worker"
                 End If
-                If (Manager_EWCRegistrationCategory And APP.Database.Lists._twbl.EWCRegistrationCategory.AdultLearningPractitioners) = APP.Database.Lists._twbl.EWCRegistrationCategory.AdultLearningPractitioners Then
+                If (Manager_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.AdultLearningPractitioners) = TeacherModel.EWCRegistrationCategoryEnum.AdultLearningPractitioners Then
                     If formatted <> "" Then formatted &= " And "
                     formatted &= "Adult learning practitioners"
                 End If
-                If (Manager_EWCRegistrationCategory And APP.Database.Lists._twbl.EWCRegistrationCategory.IndependentSpecialPost16InstitutionTeacher) = APP.Database.Lists._twbl.EWCRegistrationCategory.IndependentSpecialPost16InstitutionTeacher Then
+                If (Manager_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.IndependentSpecialPost16InstitutionTeacher) = TeacherModel.EWCRegistrationCategoryEnum.IndependentSpecialPost16InstitutionTeacher Then
                     If formatted <> "" Then formatted &= " And "
                     formatted &= "Independent Special Post-16 Institution Teacher"
                 End If
-                If (Manager_EWCRegistrationCategory And APP.Database.Lists._twbl.EWCRegistrationCategory.YouthSupportWorker) = APP.Database.Lists._twbl.EWCRegistrationCategory.YouthSupportWorker Then
+                If (Manager_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.YouthSupportWorker) = TeacherModel.EWCRegistrationCategoryEnum.YouthSupportWorker Then
                     If formatted <> "" Then formatted &= " And "
                     formatted &= "Youth Support Worker"
                 End If
-                If (Manager_EWCRegistrationCategory And APP.Database.Lists._twbl.EWCRegistrationCategory.IndependantSchoolLearningSupportWorker) = APP.Database.Lists._twbl.EWCRegistrationCategory.IndependantSchoolLearningSupportWorker Then
+                If (Manager_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.IndependantSchoolLearningSupportWorker) = TeacherModel.EWCRegistrationCategoryEnum.IndependantSchoolLearningSupportWorker Then
                     If formatted <> "" Then formatted &= " And "
                     formatted &= "Independent School Learning Support Worker"
                 End If
-                If (Manager_EWCRegistrationCategory And APP.Database.Lists._twbl.EWCRegistrationCategory.WorkBasedLearningPractitioner) = APP.Database.Lists._twbl.EWCRegistrationCategory.WorkBasedLearningPractitioner Then
+                If (Manager_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.WorkBasedLearningPractitioner) = TeacherModel.EWCRegistrationCategoryEnum.WorkBasedLearningPractitioner Then
                     If formatted <> "" Then formatted &= " And "
                     formatted &= "Work Based Learning Practitioner"
                 End If
-                If (Manager_EWCRegistrationCategory And APP.Database.Lists._twbl.EWCRegistrationCategory.FETeacher) = APP.Database.Lists._twbl.EWCRegistrationCategory.FETeacher Then
+                If (Manager_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.FETeacher) = TeacherModel.EWCRegistrationCategoryEnum.FETeacher Then
                     If formatted <> "" Then formatted &= " And "
                     formatted &= "FE Teacher"
                 End If
@@ -977,7 +977,7 @@ Partial Public Class SchoolViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Controls.APPCardViewMode.Normal
+                        Case TortenixCoreEnums.ViewModeEnum.Normal
                             ' Zero means no category flag is set, which would format to an
                             ' empty string, so Normal mode hides the field rather than show a
                             ' blank.

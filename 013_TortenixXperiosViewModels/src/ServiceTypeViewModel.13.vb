@@ -44,7 +44,7 @@ Partial Public Class ServiceTypeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' The empty-value rule applies only in Form view. In every other view mode
                     ' the field is shown even when blank.
-                    If ViewMode = DisplayModeEnum.Form Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Form Then
                         ' VB's = treats Nothing and "" as equal, so this also hides the field
                         ' when the lookup is missing, not just when the description is empty.
                         If TeacherActivityType_TeacherActivityTypeDsc = "" Then Return False
@@ -116,7 +116,7 @@ Partial Public Class ServiceTypeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = DisplayModeEnum.Form Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Form Then
                         ' 0 has no category name and formats as blank, so in Form view the
                         ' field is hidden rather than shown empty.
                         If TeacherActivityType_TeacherActivityCategory = 0 Then Return False
@@ -246,7 +246,7 @@ Partial Public Class ServiceTypeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = DisplayModeEnum.Form Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Form Then
                     End If
                     Return True
             End Select
@@ -279,7 +279,7 @@ Partial Public Class ServiceTypeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = DisplayModeEnum.Form Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Form Then
                         If Manager_EmailSignature = "" Then Return False
                     End If
                     Return True
@@ -317,7 +317,7 @@ Partial Public Class ServiceTypeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = DisplayModeEnum.Form Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Form Then
                     End If
                     Return True
             End Select
@@ -350,7 +350,7 @@ Partial Public Class ServiceTypeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = DisplayModeEnum.Form Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Form Then
                         If Manager_Theme = "" Then Return False
                     End If
                     Return True
@@ -388,7 +388,7 @@ Partial Public Class ServiceTypeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = DisplayModeEnum.Form Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Form Then
                         If Manager_WorkEmail = "" Then Return False
                     End If
                     Return True
@@ -422,7 +422,7 @@ Partial Public Class ServiceTypeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = DisplayModeEnum.Form Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Form Then
                         If Manager_Email = "" Then Return False
                     End If
                     Return True
@@ -456,7 +456,7 @@ Partial Public Class ServiceTypeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = DisplayModeEnum.Form Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Form Then
                         If Manager_Title = "" Then Return False
                     End If
                     Return True
@@ -490,7 +490,7 @@ Partial Public Class ServiceTypeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = DisplayModeEnum.Form Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Form Then
                         If Manager_FirstName = "" Then Return False
                     End If
                     Return True
@@ -524,7 +524,7 @@ Partial Public Class ServiceTypeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = DisplayModeEnum.Form Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Form Then
                         If Manager_LastName = "" Then Return False
                     End If
                     Return True
@@ -558,7 +558,7 @@ Partial Public Class ServiceTypeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = DisplayModeEnum.Form Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Form Then
                         If Manager_Mobile1 = "" Then Return False
                     End If
                     Return True
@@ -592,7 +592,7 @@ Partial Public Class ServiceTypeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = DisplayModeEnum.Form Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Form Then
                         ' The ID is nullable, so emptiness is tested with Is Nothing rather
                         ' than against "". In Form view the field is hidden both when the
                         ' lookup is missing and when it carries no ID.
@@ -631,7 +631,7 @@ Partial Public Class ServiceTypeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = DisplayModeEnum.Form Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Form Then
                     End If
                     Return True
             End Select
@@ -657,7 +657,7 @@ Partial Public Class ServiceTypeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = DisplayModeEnum.Form Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Form Then
                     End If
                     Return True
             End Select
@@ -698,7 +698,7 @@ Partial Public Class ServiceTypeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = DisplayModeEnum.Form Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Form Then
                         If AssistantManager_EmailSignature = "" Then Return False
                     End If
                     Return True
@@ -732,7 +732,7 @@ Partial Public Class ServiceTypeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = DisplayModeEnum.Form Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Form Then
                     End If
                     Return True
             End Select
@@ -765,7 +765,7 @@ Partial Public Class ServiceTypeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = DisplayModeEnum.Form Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.Form Then
                         If AssistantManager_Theme = "" Then Return False
                     End If
                     Return True

@@ -41,7 +41,7 @@ Partial Public Class StudyMemberViewModel
 
                     ' In View mode an empty value hides the field. In every other mode the field
                     ' is always shown, whatever its value.
-                    If ViewMode = PupilActivityViewData.ViewDataModeEnum.View Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         If InvoiceTransID_Tags = "" Then Return False Else Return True
                     Else
                         Return True
@@ -115,7 +115,7 @@ Partial Public Class StudyMemberViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
-                    If ViewMode = PupilActivityViewData.ViewDataModeEnum.View Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' A Date? has no empty string, so in View mode "empty" means Nothing. In
                         ' the other modes the field shows even when no date is set.
                         If Me.InvoiceTransID_ExportedDate Is Nothing Then Return False Else Return True
@@ -164,7 +164,7 @@ Partial Public Class StudyMemberViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
-                    If ViewMode = PupilActivityViewData.ViewDataModeEnum.View Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' A Nothing string compares equal to "" in VB, so when no leave reason
                         ' lookup is set, this field is hidden in View mode, just as it is for an
                         ' empty description.
@@ -213,7 +213,7 @@ Partial Public Class StudyMemberViewModel
 
                     ' A Boolean has no empty state. When the user has not specified visibility,
                     ' the flag is shown in every mode, even when its value is False.
-                    If ViewMode = PupilActivityViewData.ViewDataModeEnum.View Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         Return True
                     Else
                         Return True
@@ -259,7 +259,7 @@ Partial Public Class StudyMemberViewModel
 
                     ' As with ApplyToTuition, this Boolean flag is shown in both modes unless the
                     ' user has hidden it.
-                    If ViewMode = PupilActivityViewData.ViewDataModeEnum.View Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         Return True
                     Else
                         Return True
@@ -303,7 +303,7 @@ Partial Public Class StudyMemberViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
-                    If ViewMode = PupilActivityViewData.ViewDataModeEnum.View Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         Return True
                     Else
                         Return True
@@ -347,7 +347,7 @@ Partial Public Class StudyMemberViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
-                    If ViewMode = PupilActivityViewData.ViewDataModeEnum.View Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         Return True
                     Else
                         Return True
@@ -391,7 +391,7 @@ Partial Public Class StudyMemberViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
-                    If ViewMode = PupilActivityViewData.ViewDataModeEnum.View Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         Return True
                     Else
                         Return True
@@ -435,7 +435,7 @@ Partial Public Class StudyMemberViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
-                    If ViewMode = PupilActivityViewData.ViewDataModeEnum.View Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         Return True
                     Else
                         Return True
@@ -479,7 +479,7 @@ Partial Public Class StudyMemberViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
-                    If ViewMode = PupilActivityViewData.ViewDataModeEnum.View Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         Return True
                     Else
                         Return True
@@ -513,7 +513,7 @@ Partial Public Class StudyMemberViewModel
 
                     ' When not specified, the archive field is shown in both modes. No value is
                     ' checked to decide this.
-                    If ViewMode = PupilActivityViewData.ViewDataModeEnum.View Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         Return True
                     Else
                         Return True
@@ -559,7 +559,7 @@ Partial Public Class StudyMemberViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
-                    If ViewMode = PupilActivityViewData.ViewDataModeEnum.View Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' Zero counts as empty here: a pupil number of 0 hides the field in View
                         ' mode, while any other number, negative ones included, shows it.
                         If PupilID_PupilNo = 0 Then Return False Else Return True
@@ -605,7 +605,7 @@ Partial Public Class StudyMemberViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
-                    If ViewMode = PupilActivityViewData.ViewDataModeEnum.View Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' A Nothing last name compares equal to "", so a pupil without a lookup
                         ' hides this field in View mode.
                         If PupilID_LastName = "" Then Return False Else Return True
@@ -651,7 +651,7 @@ Partial Public Class StudyMemberViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
-                    If ViewMode = PupilActivityViewData.ViewDataModeEnum.View Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' Dietary needs and the note fields below follow the same rule: in View
                         ' mode they are hidden when Nothing or "".
                         If PupilID_DietaryNeeds = "" Then Return False Else Return True
@@ -697,7 +697,7 @@ Partial Public Class StudyMemberViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
-                    If ViewMode = PupilActivityViewData.ViewDataModeEnum.View Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         If PupilID_MedicalNotes = "" Then Return False Else Return True
                     Else
                         Return True
@@ -755,7 +755,7 @@ Partial Public Class StudyMemberViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
-                    If ViewMode = PupilActivityViewData.ViewDataModeEnum.View Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' Visibility tests the raw XML, not the formatted text, so a non-empty
                         ' value that formats to "" still shows the field.
                         If PupilID_MedicalInformationXML = "" Then Return False Else Return True
@@ -801,7 +801,7 @@ Partial Public Class StudyMemberViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
-                    If ViewMode = PupilActivityViewData.ViewDataModeEnum.View Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         If PupilID_UPID = "" Then Return False Else Return True
                     Else
                         Return True
@@ -845,7 +845,7 @@ Partial Public Class StudyMemberViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
-                    If ViewMode = PupilActivityViewData.ViewDataModeEnum.View Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' This Boolean flag is shown in both modes when visibility is not
                         ' specified, since a Boolean has no empty value to hide on.
                         Return True
@@ -891,7 +891,7 @@ Partial Public Class StudyMemberViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
-                    If ViewMode = PupilActivityViewData.ViewDataModeEnum.View Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         Return True
                     Else
                         Return True
@@ -935,7 +935,7 @@ Partial Public Class StudyMemberViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
-                    If ViewMode = PupilActivityViewData.ViewDataModeEnum.View Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         Return True
                     Else
                         Return True
@@ -979,7 +979,7 @@ Partial Public Class StudyMemberViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
-                    If ViewMode = PupilActivityViewData.ViewDataModeEnum.View Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         If PupilID_DisabilityNote = "" Then Return False Else Return True
                     Else
                         Return True

@@ -40,7 +40,7 @@ Partial Public Class StudyMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' Only Detail mode hides empty values. Other view modes fall through and show
                     ' the field even when it is empty.
-                    If (Me.ViewMode = XperiosModalities.Detail) Then
+                    If (Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Detail) Then
                         ' HasValue is False both for an empty column and when PupilID_PupilLK is
                         ' Nothing, so either case hides the field here.
                         If (Me.PupilID_Disability1.HasValue = False) Then
@@ -96,7 +96,7 @@ Partial Public Class StudyMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If (Me.ViewMode = XperiosModalities.Detail) Then
+                    If (Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Detail) Then
                         If (Me.PupilID_Disability2.HasValue = False) Then
                             Return False
                         End If
@@ -141,7 +141,7 @@ Partial Public Class StudyMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If (Me.ViewMode = XperiosModalities.Detail) Then
+                    If (Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Detail) Then
                         If (Me.PupilID_Disability3.HasValue = False) Then
                             Return False
                         End If
@@ -186,7 +186,7 @@ Partial Public Class StudyMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If (Me.ViewMode = XperiosModalities.Detail) Then
+                    If (Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Detail) Then
                         If (Me.PupilID_Disability4.HasValue = False) Then
                             Return False
                         End If
@@ -231,7 +231,7 @@ Partial Public Class StudyMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If (Me.ViewMode = XperiosModalities.Detail) Then
+                    If (Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Detail) Then
                         If (Me.PupilID_Disability5.HasValue = False) Then
                             Return False
                         End If
@@ -276,7 +276,7 @@ Partial Public Class StudyMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If (Me.ViewMode = XperiosModalities.Detail) Then
+                    If (Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Detail) Then
                         If (Me.PupilID_Disability6.HasValue = False) Then
                             Return False
                         End If
@@ -321,7 +321,7 @@ Partial Public Class StudyMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If (Me.ViewMode = XperiosModalities.Detail) Then
+                    If (Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Detail) Then
                         If (Me.PupilID_Disability7.HasValue = False) Then
                             Return False
                         End If
@@ -366,7 +366,7 @@ Partial Public Class StudyMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If (Me.ViewMode = XperiosModalities.Detail) Then
+                    If (Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Detail) Then
                         If (Me.PupilID_Disability8.HasValue = False) Then
                             Return False
                         End If
@@ -415,7 +415,7 @@ Partial Public Class StudyMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If (Me.ViewMode = XperiosModalities.Detail) Then
+                    If (Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Detail) Then
                         ' Comparing an Integer with Nothing tests against 0. In Detail mode an
                         ' offset of 0 is hidden just like a missing pupil, while 1 or -1 still
                         ' show.
@@ -494,7 +494,7 @@ Partial Public Class StudyMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If (Me.ViewMode = XperiosModalities.Detail) Then
+                    If (Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Detail) Then
                         ' VB string equality treats Nothing as equal to "". This hides the field
                         ' in Detail mode both when the stored code is empty and when there is no
                         ' linked pupil.
@@ -591,7 +591,7 @@ Partial Public Class StudyMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If (Me.ViewMode = XperiosModalities.Detail) Then
+                    If (Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Detail) Then
                         ' Nothing and "" both compare equal to "". A blank value and a missing
                         ' pupil each hide the field in Detail mode.
                         If (Me.PupilID_TimeInCare = "") Then
@@ -644,7 +644,7 @@ Partial Public Class StudyMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' There is no emptiness test here, unlike the other fields, because False is a
                     ' real answer. With no override the field shows in every view mode.
-                    If (Me.ViewMode = XperiosModalities.Detail) Then
+                    If (Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Detail) Then
                         Return True
                     End If
                     Return True
@@ -691,7 +691,7 @@ Partial Public Class StudyMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If (Me.ViewMode = XperiosModalities.Detail) Then
+                    If (Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Detail) Then
                         ' Contact IDs follow the Disability rule. A missing linked pupil or an
                         ' unset contact hides the field in Detail mode.
                         If (Me.PupilID_Contact1ID.HasValue = False) Then
@@ -738,7 +738,7 @@ Partial Public Class StudyMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If (Me.ViewMode = XperiosModalities.Detail) Then
+                    If (Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Detail) Then
                         If (Me.PupilID_Contact2ID.HasValue = False) Then
                             Return False
                         End If
@@ -783,7 +783,7 @@ Partial Public Class StudyMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If (Me.ViewMode = XperiosModalities.Detail) Then
+                    If (Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Detail) Then
                         ' This is hidden in Detail mode when no relationship type is stored,
                         ' whether or not the contact itself shows.
                         If (Me.PupilID_Contact1RelationshipType.HasValue = False) Then
@@ -830,7 +830,7 @@ Partial Public Class StudyMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If (Me.ViewMode = XperiosModalities.Detail) Then
+                    If (Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Detail) Then
                         If (Me.PupilID_Contact2RelationshipType.HasValue = False) Then
                             Return False
                         End If
@@ -875,7 +875,7 @@ Partial Public Class StudyMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If (Me.ViewMode = XperiosModalities.Detail) Then
+                    If (Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Detail) Then
                         ' Nothing and "" both compare equal to "". A blank establishment and a
                         ' missing pupil each hide the field in Detail mode.
                         If (Me.PupilID_EducationEstablishment = "") Then
@@ -940,7 +940,7 @@ Partial Public Class StudyMemberViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If (Me.ViewMode = XperiosModalities.Detail) Then
+                    If (Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Detail) Then
                         ' When the date is missing, Detail mode hides it, and
                         ' PupilID_ContactShareInfoQuestionDate_Formatted is "" as well.
                         If (Me.PupilID_ContactShareInfoQuestionDate.HasValue = False) Then

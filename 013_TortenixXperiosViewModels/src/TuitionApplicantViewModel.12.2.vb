@@ -24,7 +24,7 @@ Partial Public Class TuitionApplicantViewModel
         Get
             ' The design-time mock value 1 is non-zero, so the View-mode rule does not hide the
             ' field in a preview.
-            If DesignMode() Then Return 1
+            If IsDesignMode Then Return 1
 
             ' The lookup is read once into nLK, so the null test and the field read use the same
             ' object and the lookup property is evaluated only once per get. Each _Formatted and
@@ -115,7 +115,7 @@ Partial Public Class TuitionApplicantViewModel
     <VSEditor("tblTuitionApplicant", "SubsidyAmt")>
     Public ReadOnly Property ProgressedFrom_SubsidyAmt As Decimal
         Get
-            If DesignMode() Then Return 1
+            If IsDesignMode Then Return 1
 
             Dim nLK = ProgressedFrom_TuitionApplicantLK
 
@@ -199,7 +199,7 @@ Partial Public Class TuitionApplicantViewModel
     <VSEditor("tblTuitionApplicant", "SiblingDiscountType", MaxLength:=1)>
     Public ReadOnly Property ProgressedFrom_SiblingDiscountType As String
         Get
-            If DesignMode() Then Return "(SiblingDiscountType Value)"
+            If IsDesignMode Then Return "(SiblingDiscountType Value)"
 
             Dim nLK = ProgressedFrom_TuitionApplicantLK
 
@@ -252,7 +252,7 @@ Partial Public Class TuitionApplicantViewModel
     <VSEditor("tblTuitionApplicant", "SiblingDiscountValue")>
     Public ReadOnly Property ProgressedFrom_SiblingDiscountValue As Single
         Get
-            If DesignMode() Then Return 1
+            If IsDesignMode Then Return 1
 
             Dim nLK = ProgressedFrom_TuitionApplicantLK
 
@@ -323,7 +323,7 @@ Partial Public Class TuitionApplicantViewModel
     <VSEditor("tblTuitionApplicant", "SiblingDiscount")>
     Public ReadOnly Property ProgressedFrom_SiblingDiscount As Decimal
         Get
-            If DesignMode() Then Return 1
+            If IsDesignMode Then Return 1
 
             Dim nLK = ProgressedFrom_TuitionApplicantLK
 
@@ -387,7 +387,7 @@ Partial Public Class TuitionApplicantViewModel
     <VSEditor("tblTuitionApplicant", "MultiDiscountType", MaxLength:=1)>
     Public ReadOnly Property ProgressedFrom_MultiDiscountType As String
         Get
-            If DesignMode() Then Return "(MultiDiscountType Value)"
+            If IsDesignMode Then Return "(MultiDiscountType Value)"
 
             Dim nLK = ProgressedFrom_TuitionApplicantLK
 
@@ -458,7 +458,7 @@ Partial Public Class TuitionApplicantViewModel
     <VSEditor("tblTuitionApplicant", "MultiDiscountValue")>
     Public ReadOnly Property ProgressedFrom_MultiDiscountValue As Single
         Get
-            If DesignMode() Then Return 1
+            If IsDesignMode Then Return 1
 
             Dim nLK = ProgressedFrom_TuitionApplicantLK
 
@@ -522,7 +522,7 @@ Partial Public Class TuitionApplicantViewModel
     <VSEditor("tblTuitionApplicant", "MultiDiscount")>
     Public ReadOnly Property ProgressedFrom_MultiDiscount As Decimal
         Get
-            If DesignMode() Then Return 1
+            If IsDesignMode Then Return 1
 
             Dim nLK = ProgressedFrom_TuitionApplicantLK
 
@@ -586,7 +586,7 @@ Partial Public Class TuitionApplicantViewModel
     <VSEditor("tblTuitionApplicant", "GoodsValue")>
     Public ReadOnly Property ProgressedFrom_GoodsValue As Decimal
         Get
-            If DesignMode() Then Return 1
+            If IsDesignMode Then Return 1
 
             Dim nLK = ProgressedFrom_TuitionApplicantLK
 
@@ -650,7 +650,7 @@ Partial Public Class TuitionApplicantViewModel
     <VSEditor("tblTuitionApplicant", "VATValue")>
     Public ReadOnly Property ProgressedFrom_VATValue As Decimal
         Get
-            If DesignMode() Then Return 1
+            If IsDesignMode Then Return 1
 
             Dim nLK = ProgressedFrom_TuitionApplicantLK
 
@@ -714,7 +714,7 @@ Partial Public Class TuitionApplicantViewModel
     <VSEditor("tblTuitionApplicant", "LedgerCode")>
     Public ReadOnly Property ProgressedFrom_LedgerCode As Guid?
         Get
-            If DesignMode() Then Return Guid.Empty ' Provisional Mock Data
+            If IsDesignMode Then Return Guid.Empty ' Provisional Mock Data
 
             Dim nLK = ProgressedFrom_TuitionApplicantLK
 

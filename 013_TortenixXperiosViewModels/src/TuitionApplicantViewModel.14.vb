@@ -110,35 +110,35 @@ Partial Public Class TuitionApplicantViewModel
                 ' XperiosLanguage, unlike the labels. These Returns leave the property directly,
                 ' so retVal is only returned when the user hook supplied a value.
                 Select Case Me.VenueContactID_ContactCategory
-                    Case ValueEnums.contactTypeEnum.None
+                    Case ContactModel.ContactCategoryEnum.None
                         Return "None"
-                    Case ValueEnums.contactTypeEnum.User
+                    Case ContactModel.ContactCategoryEnum.User
                         Return "User"
-                    Case ValueEnums.contactTypeEnum.XperiosTeacher
+                    Case ContactModel.ContactCategoryEnum.XperiosTeacher
                         Return "XperiosTeacher"
-                    Case ValueEnums.contactTypeEnum.Prospect
+                    Case ContactModel.ContactCategoryEnum.Prospect
                         Return "Prospect"
-                    Case ValueEnums.contactTypeEnum.Centre
+                    Case ContactModel.ContactCategoryEnum.Centre
                         Return "Centre"
-                    Case ValueEnums.contactTypeEnum.Repairer
+                    Case ContactModel.ContactCategoryEnum.Repairer
                         Return "Repairer"
-                    Case ValueEnums.contactTypeEnum.Debtor
+                    Case ContactModel.ContactCategoryEnum.Debtor
                         Return "Debtor"
-                    Case ValueEnums.contactTypeEnum.ParentGuardian
+                    Case ContactModel.ContactCategoryEnum.ParentGuardian
                         Return "ParentGuardian"
-                    Case ValueEnums.contactTypeEnum.Teacher
+                    Case ContactModel.ContactCategoryEnum.Teacher
                         Return "Teacher"
-                    Case ValueEnums.contactTypeEnum.XperiosCustomer
+                    Case ContactModel.ContactCategoryEnum.XperiosCustomer
                         Return "XperiosCustomer"
-                    Case ValueEnums.contactTypeEnum.Creditor
+                    Case ContactModel.ContactCategoryEnum.Creditor
                         Return "Creditor"
-                    Case ValueEnums.contactTypeEnum.Pupil
+                    Case ContactModel.ContactCategoryEnum.Pupil
                         Return "Pupil"
-                    Case ValueEnums.contactTypeEnum.Booker
+                    Case ContactModel.ContactCategoryEnum.Booker
                         Return "Booker"
-                    Case ValueEnums.contactTypeEnum.School
+                    Case ContactModel.ContactCategoryEnum.School
                         Return "School"
-                    Case ValueEnums.contactTypeEnum.XperiosUser
+                    Case ContactModel.ContactCategoryEnum.XperiosUser
                         Return "XperiosUser"
                     ' Any value not in this list, including one added to contactTypeEnum later, is
                     ' shown as an empty string rather than as its number.
@@ -172,7 +172,7 @@ Partial Public Class TuitionApplicantViewModel
                         ' In table view a category of None counts as empty and hides the column
                         ' value, in the same way a missing date or blank text does for the other
                         ' fields.
-                        If Me.VenueContactID_ContactCategory = ValueEnums.contactTypeEnum.None Then Return False
+                        If Me.VenueContactID_ContactCategory = ContactModel.ContactCategoryEnum.None Then Return False
                         Return True
                     Else
                         Return True

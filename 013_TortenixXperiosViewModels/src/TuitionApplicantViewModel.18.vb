@@ -55,7 +55,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case Tortenix.Xperios.Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' Only View mode hides empty values. In every other view mode the field is
                     ' shown even when no discount code is linked.
-                    If Me.ViewMode = DataAccess.EntityViewMode.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' VB's = treats Nothing and "" as equal, so both an unlinked discount code
                         ' and an empty type code hide the field in View mode. The check reads the
                         ' raw code, not the formatted text. An unrecognised code therefore keeps
@@ -141,7 +141,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case Tortenix.Xperios.Core.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case Tortenix.Xperios.Core.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case Tortenix.Xperios.Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataAccess.EntityViewMode.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' A linked code whose value is 0 is hidden in View mode exactly like no
                         ' code, because the getter returns 0 for both.
                         If Me.DiscountCodeID_DiscountCodeValue = 0 Then Return False
@@ -180,7 +180,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case Tortenix.Xperios.Core.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case Tortenix.Xperios.Core.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case Tortenix.Xperios.Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataAccess.EntityViewMode.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' A real usage limit of 0 is hidden in View mode the same as an unlinked
                         ' code, since both read as 0.
                         If Me.DiscountCodeID_NoOfUses = 0 Then Return False
@@ -219,7 +219,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case Tortenix.Xperios.Core.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case Tortenix.Xperios.Core.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case Tortenix.Xperios.Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataAccess.EntityViewMode.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' A code that has never been used, with NoUsed = 0, is hidden in View mode
                         ' and looks the same as having no code.
                         If Me.DiscountCodeID_NoUsed = 0 Then Return False
@@ -259,7 +259,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case Tortenix.Xperios.Core.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case Tortenix.Xperios.Core.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case Tortenix.Xperios.Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataAccess.EntityViewMode.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' As with the type code, Nothing compares equal to "" here. The field is
                         ' hidden in View mode both when no discount code is linked, because the
                         ' getter returns Nothing, and when the linked code has an empty email.
@@ -303,7 +303,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case Tortenix.Xperios.Core.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case Tortenix.Xperios.Core.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case Tortenix.Xperios.Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataAccess.EntityViewMode.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' Both cases above read as Nothing, so either one hides the field in View
                         ' mode.
                         If Me.DiscountCodeID_ServiceType Is Nothing Then Return False
@@ -342,7 +342,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case Tortenix.Xperios.Core.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case Tortenix.Xperios.Core.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case Tortenix.Xperios.Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataAccess.EntityViewMode.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         If Me.DiscountCodeID_ActivitySection Is Nothing Then Return False
                         Return True
                     Else
@@ -379,7 +379,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case Tortenix.Xperios.Core.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case Tortenix.Xperios.Core.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case Tortenix.Xperios.Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataAccess.EntityViewMode.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         If Me.DiscountCodeID_ActivityLevel Is Nothing Then Return False
                         Return True
                     Else
@@ -416,7 +416,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case Tortenix.Xperios.Core.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case Tortenix.Xperios.Core.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case Tortenix.Xperios.Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataAccess.EntityViewMode.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         If Me.DiscountCodeID_Audition Is Nothing Then Return False
                         Return True
                     Else
@@ -453,7 +453,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case Tortenix.Xperios.Core.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case Tortenix.Xperios.Core.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case Tortenix.Xperios.Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataAccess.EntityViewMode.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         If Me.DiscountCodeID_ExamSession Is Nothing Then Return False
                         Return True
                     Else
@@ -490,7 +490,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case Tortenix.Xperios.Core.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case Tortenix.Xperios.Core.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case Tortenix.Xperios.Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataAccess.EntityViewMode.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         If Me.DiscountCodeID_EventID Is Nothing Then Return False
                         Return True
                     Else
@@ -518,7 +518,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case Tortenix.Xperios.Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' Archive has no value check. Unless the user hides it, it is shown in every
                     ' mode.
-                    If Me.ViewMode = DataAccess.EntityViewMode.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         Return True
                     Else
                         Return True
@@ -559,7 +559,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case Tortenix.Xperios.Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' TransID is shown in View mode whatever its value, unlike the other invoice
                     ' line fields that hide when empty.
-                    If Me.ViewMode = DataAccess.EntityViewMode.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         Return True
                     Else
                         Return True
@@ -595,7 +595,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case Tortenix.Xperios.Core.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case Tortenix.Xperios.Core.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case Tortenix.Xperios.Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataAccess.EntityViewMode.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' A TransLineNo of 0, which is also what an unlinked line returns, hides
                         ' the field in View mode.
                         If Me.Term1InvoiceLineID_TransLineNo = 0 Then Return False
@@ -638,7 +638,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case Tortenix.Xperios.Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' VATCode is shown in both modes. As a non-nullable Guid it has no null value
                     ' to hide on.
-                    If Me.ViewMode = DataAccess.EntityViewMode.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         Return True
                     Else
                         Return True
@@ -685,7 +685,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case Tortenix.Xperios.Core.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case Tortenix.Xperios.Core.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case Tortenix.Xperios.Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataAccess.EntityViewMode.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' A zero VAT rate hides the field in View mode, so a zero-rated line and
                         ' an unlinked line look the same.
                         If Me.Term1InvoiceLineID_VATRate = 0 Then Return False
@@ -735,7 +735,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case Tortenix.Xperios.Core.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case Tortenix.Xperios.Core.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case Tortenix.Xperios.Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataAccess.EntityViewMode.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' A line that costs 0 is hidden in View mode, the same as when no invoice
                         ' line is linked.
                         If Me.Term1InvoiceLineID_Cost = 0 Then Return False
@@ -774,7 +774,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case Tortenix.Xperios.Core.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case Tortenix.Xperios.Core.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case Tortenix.Xperios.Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = DataAccess.EntityViewMode.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' Hidden in View mode when no subsidy is set and also when no invoice line
                         ' is linked, since both read as Nothing.
                         If Me.Term1InvoiceLineID_Subsidy Is Nothing Then Return False

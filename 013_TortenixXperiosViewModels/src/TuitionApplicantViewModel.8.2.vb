@@ -46,7 +46,7 @@ Partial Public Class TuitionApplicantViewModel
 
     <VSEditor("tblHire", "SubsidyAmt")> Public ReadOnly Property HireID_SubsidyAmt As Decimal
         Get
-            If DesignMode() Then
+            If IsDesignMode Then
                 Return 1D
             End If
             Return HireID_HireLK?.SubsidyAmt
@@ -109,7 +109,7 @@ Partial Public Class TuitionApplicantViewModel
 
     <VSEditor("tblHire", "SiblingDiscountType", MaxLength:=1)> Public ReadOnly Property HireID_SiblingDiscountType As String
         Get
-            If DesignMode() Then
+            If IsDesignMode Then
                 Return "(SiblingDiscountType Value)"
             End If
             Return HireID_HireLK?.SiblingDiscountType
@@ -151,7 +151,7 @@ Partial Public Class TuitionApplicantViewModel
 
     <VSEditor("tblHire", "SiblingDiscountValue")> Public ReadOnly Property HireID_SiblingDiscountValue As Single
         Get
-            If DesignMode() Then
+            If IsDesignMode Then
                 Return 1.0!
             End If
             Return HireID_HireLK?.SiblingDiscountValue
@@ -203,7 +203,7 @@ Partial Public Class TuitionApplicantViewModel
 
     <VSEditor("tblHire", "SiblingDiscount")> Public ReadOnly Property HireID_SiblingDiscount As Decimal
         Get
-            If DesignMode() Then
+            If IsDesignMode Then
                 Return 1D
             End If
             Return HireID_HireLK?.SiblingDiscount
@@ -251,7 +251,7 @@ Partial Public Class TuitionApplicantViewModel
 
     <VSEditor("tblHire", "GoodsValue")> Public ReadOnly Property HireID_GoodsValue As Decimal
         Get
-            If DesignMode() Then
+            If IsDesignMode Then
                 Return 1D
             End If
             Return HireID_HireLK?.GoodsValue
@@ -299,7 +299,7 @@ Partial Public Class TuitionApplicantViewModel
 
     <VSEditor("tblHire", "VATValue")> Public ReadOnly Property HireID_VATValue As Decimal
         Get
-            If DesignMode() Then
+            If IsDesignMode Then
                 Return 1D
             End If
             Return HireID_HireLK?.VATValue

@@ -93,7 +93,7 @@ Partial Public Class VisionWorkflowItemViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          Select Case ViewModelBase.ViewMode
+          Select Case ViewMode
             Case TortenixCoreEnums.ViewModeEnum.Browse
               ' Duration = Nothing compares with 0, so in Browse mode a zero duration is hidden
               ' as if it were empty.
@@ -162,7 +162,7 @@ Partial Public Class VisionWorkflowItemViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          Select Case ViewModelBase.ViewMode
+          Select Case ViewMode
             Case Else
               Return True
           End Select
@@ -260,7 +260,7 @@ Partial Public Class VisionWorkflowItemViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          Select Case ViewModelBase.ViewMode
+          Select Case ViewMode
             Case TortenixCoreEnums.ViewModeEnum.Browse
               If TortenixForm Is Nothing Then
                 Return False
@@ -342,7 +342,7 @@ Partial Public Class VisionWorkflowItemViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          Select Case ViewModelBase.ViewMode
+          Select Case ViewMode
             Case TortenixCoreEnums.ViewModeEnum.Browse
               ' Progress = Nothing compares with 0.0, so a step at zero progress is hidden in
               ' Browse mode.
@@ -438,7 +438,7 @@ Partial Public Class VisionWorkflowItemViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          Select Case ViewModelBase.ViewMode
+          Select Case ViewMode
             Case TortenixCoreEnums.ViewModeEnum.Browse
               ' In VB, Nothing = "" is True, so both an unset and an empty value hide the field
               ' in Browse mode.
@@ -536,7 +536,7 @@ Partial Public Class VisionWorkflowItemViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          Select Case ViewModelBase.ViewMode
+          Select Case ViewMode
             Case TortenixCoreEnums.ViewModeEnum.Browse
               ' A zero offset compares equal to Nothing and is hidden in Browse mode.
               If StartDateOffset = Nothing Then
@@ -646,7 +646,7 @@ Partial Public Class VisionWorkflowItemViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          Select Case ViewModelBase.ViewMode
+          Select Case ViewMode
             Case TortenixCoreEnums.ViewModeEnum.Browse
               If Submitted Is Nothing Then
                 Return False
@@ -714,7 +714,7 @@ Partial Public Class VisionWorkflowItemViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          Select Case ViewModelBase.ViewMode
+          Select Case ViewMode
             Case TortenixCoreEnums.ViewModeEnum.Browse
               ' Nothing and "" both count as empty here.
               If TaskDescription = "" Then
@@ -816,7 +816,7 @@ Partial Public Class VisionWorkflowItemViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          Select Case ViewModelBase.ViewMode
+          Select Case ViewMode
             Case TortenixCoreEnums.ViewModeEnum.Browse
               If VisionObservation Is Nothing Then
                 Return False
@@ -885,7 +885,7 @@ Partial Public Class VisionWorkflowItemViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          Select Case ViewModelBase.ViewMode
+          Select Case ViewMode
             Case Else
               Return True
           End Select
@@ -946,7 +946,7 @@ Partial Public Class VisionWorkflowItemViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          Select Case ViewModelBase.ViewMode
+          Select Case ViewMode
             Case Else
               Return True
           End Select
@@ -1008,7 +1008,7 @@ Partial Public Class VisionWorkflowItemViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          Select Case ViewModelBase.ViewMode
+          Select Case ViewMode
             Case TortenixCoreEnums.ViewModeEnum.Browse
               ' Nothing and "" both count as empty here.
               If VisionWorkflowItemDsc = "" Then
@@ -1075,7 +1075,7 @@ Partial Public Class VisionWorkflowItemViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          Select Case ViewModelBase.ViewMode
+          Select Case ViewMode
             Case TortenixCoreEnums.ViewModeEnum.Browse
               ' A zero item number compares equal to Nothing and is hidden in Browse mode.
               If VisionWorkflowItemNo = Nothing Then
@@ -1142,7 +1142,7 @@ Partial Public Class VisionWorkflowItemViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          Select Case ViewModelBase.ViewMode
+          Select Case ViewMode
             Case TortenixCoreEnums.ViewModeEnum.Browse
               ' A zero predecessor compares equal to Nothing and is hidden in Browse mode.
               If VisionWorkflowItemPredecessor = Nothing Then
@@ -1238,7 +1238,7 @@ Partial Public Class VisionWorkflowItemViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          Select Case ViewModelBase.ViewMode
+          Select Case ViewMode
             Case Else
               Return True
           End Select
@@ -1491,7 +1491,7 @@ Partial Public Class VisionWorkflowItemViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          Select Case ViewModelBase.ViewMode
+          Select Case ViewMode
             Case TortenixCoreEnums.ViewModeEnum.Browse
               ' With no form selected the description is Nothing, which compares equal to "" and
               ' hides the field.
@@ -1574,7 +1574,7 @@ Partial Public Class VisionWorkflowItemViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          Select Case ViewModelBase.ViewMode
+          Select Case ViewMode
             Case TortenixCoreEnums.ViewModeEnum.Browse
               If TortenixForm_TortenixFormType = Nothing Then
                 Return False
@@ -1744,7 +1744,7 @@ Partial Public Class VisionWorkflowItemViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          Select Case ViewModelBase.ViewMode
+          Select Case ViewMode
             Case Else
               Return True
           End Select
@@ -1771,7 +1771,7 @@ Partial Public Class VisionWorkflowItemViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          Select Case ViewModelBase.ViewMode
+          Select Case ViewMode
             Case Else
               Return True
           End Select
@@ -1811,7 +1811,7 @@ Partial Public Class VisionWorkflowItemViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          Select Case ViewModelBase.ViewMode
+          Select Case ViewMode
             Case TortenixCoreEnums.ViewModeEnum.Browse
               ' With no observation selected the description is Nothing, which compares equal to
               ' "" and hides the field.
@@ -1846,7 +1846,7 @@ Partial Public Class VisionWorkflowItemViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          Select Case ViewModelBase.ViewMode
+          Select Case ViewMode
             Case Else
               Return True
           End Select
