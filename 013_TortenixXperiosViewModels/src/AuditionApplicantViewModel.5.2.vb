@@ -76,7 +76,7 @@ Partial Public Class AuditionApplicantViewModel
         Case CheckVisibilityEnum.Notspecified
           ' View mode hides a missing date so read-only screens show no blank row. Other modes
           ' keep the field visible so a value can be entered.
-          If Me.ViewMode = CaptureType.View Then
+          If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
             If Booker_AnonymisedDate Is Nothing Then
               Return False
             Else
@@ -546,7 +546,7 @@ Partial Public Class AuditionApplicantViewModel
         Case CheckVisibilityEnum.Show
           Return True
         Case CheckVisibilityEnum.Notspecified
-          If Me.ViewMode = CaptureType.View Then
+          If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
             ' VB compares a Nothing string as equal to "", so a missing contact and a blank
             ' account number both hide the field in View mode.
             If Booker_AccountNo = "" Then
@@ -600,7 +600,7 @@ Partial Public Class AuditionApplicantViewModel
         Case CheckVisibilityEnum.Show
           Return True
         Case CheckVisibilityEnum.Notspecified
-          If Me.ViewMode = CaptureType.View Then
+          If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
             ' Zero counts as no customer number. In View mode an unset number is hidden rather
             ' than shown as 0.
             If Booker_CustomerNo = 0 Then
@@ -655,7 +655,7 @@ Partial Public Class AuditionApplicantViewModel
         Case CheckVisibilityEnum.Show
           Return True
         Case CheckVisibilityEnum.Notspecified
-          If Me.ViewMode = CaptureType.View Then
+          If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
             ' Only Nothing hides the area; any Guid value counts as set.
             If Booker_SchoolArea Is Nothing Then
               Return False
@@ -707,7 +707,7 @@ Partial Public Class AuditionApplicantViewModel
         Case CheckVisibilityEnum.Show
           Return True
         Case CheckVisibilityEnum.Notspecified
-          If Me.ViewMode = CaptureType.View Then
+          If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
             If Booker_CentreArea Is Nothing Then
               Return False
             Else
@@ -758,7 +758,7 @@ Partial Public Class AuditionApplicantViewModel
         Case CheckVisibilityEnum.Show
           Return True
         Case CheckVisibilityEnum.Notspecified
-          If Me.ViewMode = CaptureType.View Then
+          If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
             If Booker_TeacherArea Is Nothing Then
               Return False
             Else
@@ -823,7 +823,7 @@ Partial Public Class AuditionApplicantViewModel
         Case CheckVisibilityEnum.Show
           Return True
         Case CheckVisibilityEnum.Notspecified
-          If Me.ViewMode = CaptureType.View Then
+          If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
             ' A blank account number hides the field in View mode. So does an unloaded debtor,
             ' because the value is then Nothing.
             If Debtor_AccountNo = "" Then
@@ -894,7 +894,7 @@ Partial Public Class AuditionApplicantViewModel
         Case CheckVisibilityEnum.Show
           Return True
         Case CheckVisibilityEnum.Notspecified
-          If Me.ViewMode = CaptureType.View Then
+          If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
             ' Nothing and "" compare equal in VB, so a missing debtor and a blank status both
             ' hide the field in View mode.
             If Debtor_DebtorStatus = "" Then

@@ -21,8 +21,8 @@ Partial Public Class ConfigurationViewModel
             End Select
 
             Select Case ViewMode
-                Case RecordCardBaseViewModelGenericBase.ViewModeEnum.Add, RecordCardBaseViewModelGenericBase.ViewModeEnum.Edit
-                Case RecordCardBaseViewModelGenericBase.ViewModeEnum.View
+                Case TortenixCoreEnums.ViewModeEnum.Add, TortenixCoreEnums.ViewModeEnum.Edit
+                Case TortenixCoreEnums.ViewModeEnum.View
                     ' In View mode a zero value hides the field. Add and Edit always show it so
                     ' the value can be entered.
                     If AutoGenerateIndirectTuitionCreditAfterDays = 0 Then
@@ -107,7 +107,7 @@ Partial Public Class ConfigurationViewModel
             Select Case ViewMode
                 ' All three modes leave the field shown, so this setting has no value-based hiding
                 ' in View mode.
-                Case RecordCardBaseViewModelGenericBase.ViewModeEnum.Add, RecordCardBaseViewModelGenericBase.ViewModeEnum.Edit, RecordCardBaseViewModelGenericBase.ViewModeEnum.View
+                Case TortenixCoreEnums.ViewModeEnum.Add, TortenixCoreEnums.ViewModeEnum.Edit, TortenixCoreEnums.ViewModeEnum.View
             End Select
 
             Return True
@@ -176,7 +176,7 @@ Partial Public Class ConfigurationViewModel
 
 
             Select Case ViewMode
-                Case RecordCardBaseViewModelGenericBase.ViewModeEnum.Add, RecordCardBaseViewModelGenericBase.ViewModeEnum.Edit, RecordCardBaseViewModelGenericBase.ViewModeEnum.View
+                Case TortenixCoreEnums.ViewModeEnum.Add, TortenixCoreEnums.ViewModeEnum.Edit, TortenixCoreEnums.ViewModeEnum.View
             End Select
 
             Return True
@@ -242,7 +242,7 @@ Partial Public Class ConfigurationViewModel
 
 
             Select Case ViewMode
-                Case RecordCardBaseViewModelGenericBase.ViewModeEnum.Add, RecordCardBaseViewModelGenericBase.ViewModeEnum.Edit, RecordCardBaseViewModelGenericBase.ViewModeEnum.View
+                Case TortenixCoreEnums.ViewModeEnum.Add, TortenixCoreEnums.ViewModeEnum.Edit, TortenixCoreEnums.ViewModeEnum.View
             End Select
 
             Return True
@@ -314,8 +314,8 @@ Partial Public Class ConfigurationViewModel
             End Select
 
             Select Case ViewMode
-                Case RecordCardBaseViewModelGenericBase.ViewModeEnum.Add, RecordCardBaseViewModelGenericBase.ViewModeEnum.Edit
-                Case RecordCardBaseViewModelGenericBase.ViewModeEnum.View
+                Case TortenixCoreEnums.ViewModeEnum.Add, TortenixCoreEnums.ViewModeEnum.Edit
+                Case TortenixCoreEnums.ViewModeEnum.View
                     ' In Visual Basic a Nothing string compares equal to "". A missing name
                     ' therefore hides the field in View mode just as an empty one does, including
                     ' when there is no ItemModel and the getter returns "".
@@ -428,7 +428,7 @@ Partial Public Class ConfigurationViewModel
 
 
             Select Case ViewMode
-                Case RecordCardBaseViewModelGenericBase.ViewModeEnum.Add, RecordCardBaseViewModelGenericBase.ViewModeEnum.Edit, RecordCardBaseViewModelGenericBase.ViewModeEnum.View
+                Case TortenixCoreEnums.ViewModeEnum.Add, TortenixCoreEnums.ViewModeEnum.Edit, TortenixCoreEnums.ViewModeEnum.View
             End Select
 
             Return True
@@ -583,8 +583,8 @@ Partial Public Class ConfigurationViewModel
             End Select
 
             Select Case ViewMode
-                Case RecordCardBaseViewModelGenericBase.ViewModeEnum.Add, RecordCardBaseViewModelGenericBase.ViewModeEnum.Edit
-                Case RecordCardBaseViewModelGenericBase.ViewModeEnum.View
+                Case TortenixCoreEnums.ViewModeEnum.Add, TortenixCoreEnums.ViewModeEnum.Edit
+                Case TortenixCoreEnums.ViewModeEnum.View
                     ' CalculationOrder is nullable, so when it holds Nothing the comparison with 0
                     ' yields Nothing, which If treats as False. A null order therefore stays
                     ' visible in View mode; only an explicit 0 hides it.
@@ -712,7 +712,7 @@ Partial Public Class ConfigurationViewModel
 
 
             Select Case ViewMode
-                Case RecordCardBaseViewModelGenericBase.ViewModeEnum.Add, RecordCardBaseViewModelGenericBase.ViewModeEnum.Edit, RecordCardBaseViewModelGenericBase.ViewModeEnum.View
+                Case TortenixCoreEnums.ViewModeEnum.Add, TortenixCoreEnums.ViewModeEnum.Edit, TortenixCoreEnums.ViewModeEnum.View
             End Select
 
             Return True
@@ -778,7 +778,7 @@ Partial Public Class ConfigurationViewModel
 
 
             Select Case ViewMode
-                Case RecordCardBaseViewModelGenericBase.ViewModeEnum.Add, RecordCardBaseViewModelGenericBase.ViewModeEnum.Edit, RecordCardBaseViewModelGenericBase.ViewModeEnum.View
+                Case TortenixCoreEnums.ViewModeEnum.Add, TortenixCoreEnums.ViewModeEnum.Edit, TortenixCoreEnums.ViewModeEnum.View
             End Select
 
             Return True
@@ -844,7 +844,7 @@ Partial Public Class ConfigurationViewModel
 
 
             Select Case ViewMode
-                Case RecordCardBaseViewModelGenericBase.ViewModeEnum.Add, RecordCardBaseViewModelGenericBase.ViewModeEnum.Edit, RecordCardBaseViewModelGenericBase.ViewModeEnum.View
+                Case TortenixCoreEnums.ViewModeEnum.Add, TortenixCoreEnums.ViewModeEnum.Edit, TortenixCoreEnums.ViewModeEnum.View
             End Select
 
             Return True
@@ -914,8 +914,8 @@ Partial Public Class ConfigurationViewModel
             End Select
 
             Select Case ViewMode
-                Case RecordCardBaseViewModelGenericBase.ViewModeEnum.Add, RecordCardBaseViewModelGenericBase.ViewModeEnum.Edit
-                Case RecordCardBaseViewModelGenericBase.ViewModeEnum.View
+                Case TortenixCoreEnums.ViewModeEnum.Add, TortenixCoreEnums.ViewModeEnum.Edit
+                Case TortenixCoreEnums.ViewModeEnum.View
                     ' A Nothing string compares equal to "", so a missing company number hides the
                     ' field in View mode as well as an empty one.
                     If CompanyNo = "" Then

@@ -5,6 +5,11 @@ Imports Tortenix.Xperios.Models
 
 Partial Public Class ConfigurationViewModel
 
+    ''' <summary>The card states the field rules test ViewMode against: a locked card is one shown read only.</summary>
+    Public Enum RecordCardState
+        Locked = TortenixCoreEnums.ViewModeEnum.ViewMode
+    End Enum
+
 
 #Region " Lookup Models "
 

@@ -5,6 +5,30 @@ Partial Public Class ContactLedgerViewModelCollection
     Implements IContactLedgerViewModelCollection
     Implements IExcelViewModel
 
+    ''' <summary>Ledger TransType codes the totals read (the codes DebtorsManager describes).</summary>
+    Public Enum TransTypes
+        Invoice = 110
+        ManualCredit = 120
+        Receipt = 520
+        Refund = 560
+        CardRefund = 580
+        Allocation = 810
+    End Enum
+
+    ''' <summary>ContactViewModel.SelectedTabIndex of the sections that hold invoices (see CurrentTabContactCategory).</summary>
+    Public Enum TabsEnum
+        TabPosts = 2
+        SchoolTab = 3
+        SocietyTab = 4
+        TeacherTab = 5
+    End Enum
+
+    Public Enum AllocationMode
+        smaNotSet = 0
+        smaExactValue = 1
+        smaHireCompleted = 2
+    End Enum
+
     Private m_PaymentScheduleViewModelCollection As PaymentScheduleViewModelCollection
     Private m_DepositViewModelCollection As DepositViewModelCollection
     Private m_CardTransactionViewModelCollection As CardTransactionViewModelCollection

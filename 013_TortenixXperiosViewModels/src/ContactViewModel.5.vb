@@ -392,15 +392,15 @@ Partial Public Class ContactViewModel
       ' A user-supplied formatted value overrides the built-in names.
       If UserGetFormattedValue("BusinessType_BusinessTypeCategory", Dsc) = True Then Return Dsc
       Select Case BusinessType_BusinessTypeCategory
-        Case BusinessTypeCategoryEnum.School : Return "School"
-        Case BusinessTypeCategoryEnum.Charity : Return "Charity"
-        Case BusinessTypeCategoryEnum.Business : Return "Business"
-        Case BusinessTypeCategoryEnum.College : Return "College"
-        Case BusinessTypeCategoryEnum.Conservatoire : Return "Conservatoire"
-        Case BusinessTypeCategoryEnum.Choir : Return "Choir"
-        Case BusinessTypeCategoryEnum.Club : Return "Club"
-        Case BusinessTypeCategoryEnum.Group : Return "Group"
-        Case BusinessTypeCategoryEnum.Orchestra : Return "Orchestra"
+        Case BusinessTypeModel.BusinessTypeCategoryEnum.School : Return "School"
+        Case BusinessTypeModel.BusinessTypeCategoryEnum.Charity : Return "Charity"
+        Case BusinessTypeModel.BusinessTypeCategoryEnum.Business : Return "Business"
+        Case BusinessTypeModel.BusinessTypeCategoryEnum.College : Return "College"
+        Case BusinessTypeModel.BusinessTypeCategoryEnum.Conservatoire : Return "Conservatoire"
+        Case BusinessTypeModel.BusinessTypeCategoryEnum.Choir : Return "Choir"
+        Case BusinessTypeModel.BusinessTypeCategoryEnum.Club : Return "Club"
+        Case BusinessTypeModel.BusinessTypeCategoryEnum.Group : Return "Group"
+        Case BusinessTypeModel.BusinessTypeCategoryEnum.Orchestra : Return "Orchestra"
         ' Any category not listed, including 0, formats as "".
         Case Else : Return ""
       End Select

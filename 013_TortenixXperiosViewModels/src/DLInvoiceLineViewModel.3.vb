@@ -435,39 +435,39 @@ Public Partial Class DLInvoiceLineViewModel
 			' A null or unlisted SourceType matches no case and falls through to an empty
 			' string.
 			Select Case SourceType
-				Case XperiosInvoiceSourceTypeEnum.Manual
+				Case DLInvoiceLineModel.SourceTypeEnum.Manual
 					Return "Manual"
-				Case XperiosInvoiceSourceTypeEnum.TuitionCharge
+				Case DLInvoiceLineModel.SourceTypeEnum.TuitionCharge
 					Return "Tuition Charge"
-				Case XperiosInvoiceSourceTypeEnum.Audition
+				Case DLInvoiceLineModel.SourceTypeEnum.Audition
 					Return "Audition"
-				Case XperiosInvoiceSourceTypeEnum.EventCharge
+				Case DLInvoiceLineModel.SourceTypeEnum.EventCharge
 					Return "Event Charge"
-				Case XperiosInvoiceSourceTypeEnum.StudyCharge
+				Case DLInvoiceLineModel.SourceTypeEnum.StudyCharge
 					Return "Study Charge"
-				Case XperiosInvoiceSourceTypeEnum.ExamSessionCharge
+				Case DLInvoiceLineModel.SourceTypeEnum.ExamSessionCharge
 					Return "Exam Session Charge"
-				Case XperiosInvoiceSourceTypeEnum.GroupMembershipExtra
+				Case DLInvoiceLineModel.SourceTypeEnum.GroupMembershipExtra
 					Return "Group Membership Extra"
-				Case XperiosInvoiceSourceTypeEnum.EventExtra
+				Case DLInvoiceLineModel.SourceTypeEnum.EventExtra
 					Return "Event Extra"
-				Case XperiosInvoiceSourceTypeEnum.ExamSessionAccompanist
+				Case DLInvoiceLineModel.SourceTypeEnum.ExamSessionAccompanist
 					Return "Exam Session Accompanist"
-				Case XperiosInvoiceSourceTypeEnum.DeliveryCharge
+				Case DLInvoiceLineModel.SourceTypeEnum.DeliveryCharge
 					Return "Delivery Charge"
-				Case XperiosInvoiceSourceTypeEnum.GroupMembershipInvoice
+				Case DLInvoiceLineModel.SourceTypeEnum.GroupMembershipInvoice
 					Return "Group Membership"
-				Case XperiosInvoiceSourceTypeEnum.ExamCertificateCost
+				Case DLInvoiceLineModel.SourceTypeEnum.ExamCertificateCost
 					Return "Exam Certificate Cost"
-				Case XperiosInvoiceSourceTypeEnum.ResourcePurchase
+				Case DLInvoiceLineModel.SourceTypeEnum.ResourcePurchase
 					Return "Resource Purchase"
-				Case XperiosInvoiceSourceTypeEnum.SchoolHireInvoice
+				Case DLInvoiceLineModel.SourceTypeEnum.SchoolHireInvoice
 					Return "Hire Charge"
-				Case XperiosInvoiceSourceTypeEnum.SchoolContract
+				Case DLInvoiceLineModel.SourceTypeEnum.SchoolContract
 					Return "School Contract"
-				Case XperiosInvoiceSourceTypeEnum.SchoolSubsidy
+				Case DLInvoiceLineModel.SourceTypeEnum.SchoolSubsidy
 					Return "Tuition Subsidy"
-				Case XperiosInvoiceSourceTypeEnum.HireSubsidy
+				Case DLInvoiceLineModel.SourceTypeEnum.HireSubsidy
 					Return "Hire Subsidy"
 				Case Else
 					Return ""

@@ -588,7 +588,7 @@ Partial Public Class EventViewModel
         ActivityPlanViewModelCollection = New ActivityPlanViewModelCollection(Me, Me, False) With {
             .ScheduleOwnerName = DisplayName,
             .ScheduleOwnerID = EventID,
-            .ScheduleOwnerType = ScheduleOwnerTypeEnum.eventt
+            .ScheduleOwnerType = ScheduleOwnerTypeEnum.[Event]
         }
 
         ' All collections are created before the base initialisation runs.

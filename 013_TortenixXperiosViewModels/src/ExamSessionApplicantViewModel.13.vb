@@ -347,21 +347,21 @@ Partial Public Class ExamSessionApplicantViewModel
                 ' The cases compare against enum members. A 0, or any value not listed here, falls
                 ' through to Case Else.
                 Select Case AdditionalInformationForm_TortenixFormType
-                    Case TortenixCoreEnums.TortenixForm_TypeEnum.AuditionApplication
+                    Case TortenixFormModel.TortenixFormTypeEnum.AuditionApplication
                         vfi = "Audition Application"
-                    Case TortenixCoreEnums.TortenixForm_TypeEnum.EventApplication
+                    Case TortenixFormModel.TortenixFormTypeEnum.EventApplication
                         vfi = "Event Application"
-                    Case TortenixCoreEnums.TortenixForm_TypeEnum.ExamApplication
+                    Case TortenixFormModel.TortenixFormTypeEnum.ExamApplication
                         vfi = "Exam Application"
-                    Case TortenixCoreEnums.TortenixForm_TypeEnum.GroupApplication
+                    Case TortenixFormModel.TortenixFormTypeEnum.GroupApplication
                         vfi = "Group Application"
-                    Case TortenixCoreEnums.TortenixForm_TypeEnum.TuitionApplication
+                    Case TortenixFormModel.TortenixFormTypeEnum.TuitionApplication
                         vfi = "Tuition Application"
-                    Case TortenixCoreEnums.TortenixForm_TypeEnum.HireApplication
+                    Case TortenixFormModel.TortenixFormTypeEnum.HireApplication
                         vfi = "Hire Application"
-                    Case TortenixCoreEnums.TortenixForm_TypeEnum.RecordCard
+                    Case TortenixFormModel.TortenixFormTypeEnum.RecordCard
                         vfi = "Record Card"
-                    Case TortenixCoreEnums.TortenixForm_TypeEnum.NoteOfInterest
+                    Case TortenixFormModel.TortenixFormTypeEnum.NoteOfInterest
                         vfi = "Note Of Interest"
                     ' An unmatched type shows as empty text rather than a number. That includes
                     ' the 0 a missing form produces.

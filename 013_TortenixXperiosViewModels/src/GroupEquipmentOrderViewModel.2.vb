@@ -506,13 +506,13 @@ Partial Public Class GroupEquipmentOrderViewModel
             ' A Byte is compared with the enum members. A value with no matching member, including
             ' the 0 from a missing lookup unless some member equals 0, displays as "".
             Select Case Me.InvoiceTransID_InvoiceType
-                Case Enums.InvoiceTransID_InvoiceTypeEnum.YearlyInvoice : Return "Yearly Invoice"
-                Case Enums.InvoiceTransID_InvoiceTypeEnum.AuditionInvoice : Return "Audition"
-                Case Enums.InvoiceTransID_InvoiceTypeEnum.EventInvoice : Return "Event"
-                Case Enums.InvoiceTransID_InvoiceTypeEnum.StudyInvoice : Return "Study"
-                Case Enums.InvoiceTransID_InvoiceTypeEnum.ExamSessionInvoice : Return "Exams Sessions"
-                Case Enums.InvoiceTransID_InvoiceTypeEnum.ResourcePurchase : Return "Resource Purchase"
-                Case Enums.InvoiceTransID_InvoiceTypeEnum.TermlyInvoice : Return "Termly Invoice"
+                Case DLInvoiceModel.InvoiceTypeEnum.YearlyInvoice : Return "Yearly Invoice"
+                Case DLInvoiceModel.InvoiceTypeEnum.AuditionInvoice : Return "Audition"
+                Case DLInvoiceModel.InvoiceTypeEnum.EventInvoice : Return "Event"
+                Case DLInvoiceModel.InvoiceTypeEnum.StudyInvoice : Return "Study"
+                Case DLInvoiceModel.InvoiceTypeEnum.ExamSessionInvoice : Return "Exams Sessions"
+                Case DLInvoiceModel.InvoiceTypeEnum.ResourcePurchase : Return "Resource Purchase"
+                Case DLInvoiceModel.InvoiceTypeEnum.TermlyInvoice : Return "Termly Invoice"
                 Case Else : Return ""
             End Select
         End Get

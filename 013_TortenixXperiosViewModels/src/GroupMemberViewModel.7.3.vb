@@ -420,17 +420,17 @@ Partial Class GroupMemberViewModel
           ' Case Nothing matches both a null and an empty status, because VB string comparison
           ' treats them as equal. Any code not listed below also gives an empty string.
           Case Nothing : tmpValue = ""
-          Case TortenixEnums.PupilStatusEnum.Active : tmpValue = "Active"
-          Case TortenixEnums.PupilStatusEnum.Cancelled : tmpValue = "Cancelled Application"
-          Case TortenixEnums.PupilStatusEnum.OfferDeclined : tmpValue = "Offer Declined"
-          Case TortenixEnums.PupilStatusEnum.Evaluating : tmpValue = "Evaluating"
-          Case TortenixEnums.PupilStatusEnum.ModificationRequested : tmpValue = "Modification Requested"
-          Case TortenixEnums.PupilStatusEnum.Offered : tmpValue = "Offered"
-          Case TortenixEnums.PupilStatusEnum.RequestedCancellation : tmpValue = "Requested Cancellation"
-          Case TortenixEnums.PupilStatusEnum.SubmittedAudition : tmpValue = "Submitted For Audition"
-          Case TortenixEnums.PupilStatusEnum.ValidationRequired : tmpValue = "Validation Required"
-          Case TortenixEnums.PupilStatusEnum.Waiting : tmpValue = "Waiting List"
-          Case TortenixEnums.PupilStatusEnum.Progressing : tmpValue = "Progressing"
+          Case GroupMemberModel.StatusEnum.Active : tmpValue = "Active"
+          Case GroupMemberModel.StatusEnum.Cancelled : tmpValue = "Cancelled Application"
+          Case GroupMemberModel.StatusEnum.OfferDeclined : tmpValue = "Offer Declined"
+          Case GroupMemberModel.StatusEnum.Evaluating : tmpValue = "Evaluating"
+          Case GroupMemberModel.StatusEnum.ModificationRequested : tmpValue = "Modification Requested"
+          Case GroupMemberModel.StatusEnum.Offered : tmpValue = "Offered"
+          Case GroupMemberModel.StatusEnum.RequestedCancellation : tmpValue = "Requested Cancellation"
+          Case GroupMemberModel.StatusEnum.SubmittedAudition : tmpValue = "Submitted For Audition"
+          Case GroupMemberModel.StatusEnum.ValidationRequired : tmpValue = "Validation Required"
+          Case GroupMemberModel.StatusEnum.Waiting : tmpValue = "Waiting List"
+          Case GroupMemberModel.StatusEnum.Progressing : tmpValue = "Progressing"
           Case Else
             tmpValue = ""
         End Select

@@ -761,39 +761,39 @@ Partial Public Class HireViewModel
             ' The stored Byte is matched against PupilFeeSource members. The user hook on the
             ' line above still takes precedence over these fixed captions.
             Select Case Term3InvoiceLineID_SourceType
-                Case PupilFeeSource.Manual
+                Case DLInvoiceLineModel.SourceTypeEnum.Manual
                     Return "Manual"
-                Case PupilFeeSource.TuitionCharge
+                Case DLInvoiceLineModel.SourceTypeEnum.TuitionCharge
                     Return "Tuition Charge"
-                Case PupilFeeSource.AuditionCharge
+                Case DLInvoiceLineModel.SourceTypeEnum.AuditionCharge
                     Return "Audition"
-                Case PupilFeeSource.EventCharge
+                Case DLInvoiceLineModel.SourceTypeEnum.EventCharge
                     Return "Event Charge"
-                Case PupilFeeSource.StudyCharge
+                Case DLInvoiceLineModel.SourceTypeEnum.StudyCharge
                     Return "Study Charge"
-                Case PupilFeeSource.ExamCharge
+                Case DLInvoiceLineModel.SourceTypeEnum.ExamCharge
                     Return "Exam Session Charge"
-                Case PupilFeeSource.ExtraMemberCharge
+                Case DLInvoiceLineModel.SourceTypeEnum.ExtraMemberCharge
                     Return "Group Membership Extra"
-                Case PupilFeeSource.ExtraEventCharge
+                Case DLInvoiceLineModel.SourceTypeEnum.ExtraEventCharge
                     Return "Event Extra"
-                Case PupilFeeSource.ExamAccompanistCharge
+                Case DLInvoiceLineModel.SourceTypeEnum.ExamAccompanistCharge
                     Return "Exam Session Accompanist"
-                Case PupilFeeSource.DeliveryCharge
+                Case DLInvoiceLineModel.SourceTypeEnum.DeliveryCharge
                     Return "Delivery Charge"
-                Case PupilFeeSource.MembershipCharge
+                Case DLInvoiceLineModel.SourceTypeEnum.MembershipCharge
                     Return "Group Membership"
-                Case PupilFeeSource.CertificateCost
+                Case DLInvoiceLineModel.SourceTypeEnum.CertificateCost
                     Return "Exam Certificate Cost"
-                Case PupilFeeSource.ResourcePurchase
+                Case DLInvoiceLineModel.SourceTypeEnum.ResourcePurchase
                     Return "Resource Purchase"
-                Case PupilFeeSource.HireCharge
+                Case DLInvoiceLineModel.SourceTypeEnum.HireCharge
                     Return "Hire Charge"
-                Case PupilFeeSource.ContractCharge
+                Case DLInvoiceLineModel.SourceTypeEnum.ContractCharge
                     Return "School Contract"
-                Case PupilFeeSource.TuitionSubsidy
+                Case DLInvoiceLineModel.SourceTypeEnum.TuitionSubsidy
                     Return "Tuition Subsidy"
-                Case PupilFeeSource.HireSubsidy
+                Case DLInvoiceLineModel.SourceTypeEnum.HireSubsidy
                     Return "Hire Subsidy"
             End Select
             ' A source value with no case above, including any PupilFeeSource member not

@@ -518,41 +518,41 @@ Partial Public Class HireViewModel
                 ' these tests fixes the order of names in the text. For example, a group holding
                 ' the CentreTuition and Exams bits formats as "Centre Tuition And Exams". Bits
                 ' outside these nine categories add nothing to the text.
-                If (Remission_ServiceTypeCategoryGroup And ServicetypecategoryEnum.CentreTuition) = ServicetypecategoryEnum.CentreTuition Then
+                If (Remission_ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.CentreTuition) = RemissionModel.ServiceTypeCategoryGroupEnum.CentreTuition Then
                     ' The separator goes in only once something has been appended, so a single
                     ' category has no leading " And ".
                     If ValueFormatted <> "" Then ValueFormatted &= " And "
                     ValueFormatted &= "Centre Tuition"
                 End If
-                If (Remission_ServiceTypeCategoryGroup And ServicetypecategoryEnum.Exams) = ServicetypecategoryEnum.Exams Then
+                If (Remission_ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.Exams) = RemissionModel.ServiceTypeCategoryGroupEnum.Exams Then
                     If ValueFormatted <> "" Then ValueFormatted &= " And "
                     ValueFormatted &= "Exams"
                 End If
-                If (Remission_ServiceTypeCategoryGroup And ServicetypecategoryEnum.ResourceHire) = ServicetypecategoryEnum.ResourceHire Then
+                If (Remission_ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.ResourceHire) = RemissionModel.ServiceTypeCategoryGroupEnum.ResourceHire Then
                     If ValueFormatted <> "" Then ValueFormatted &= " And "
                     ValueFormatted &= "Resource Hire"
                 End If
-                If (Remission_ServiceTypeCategoryGroup And ServicetypecategoryEnum.SchoolTuition) = ServicetypecategoryEnum.SchoolTuition Then
+                If (Remission_ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.SchoolTuition) = RemissionModel.ServiceTypeCategoryGroupEnum.SchoolTuition Then
                     If ValueFormatted <> "" Then ValueFormatted &= " And "
                     ValueFormatted &= "School Tuition"
                 End If
-                If (Remission_ServiceTypeCategoryGroup And ServicetypecategoryEnum.Studies) = ServicetypecategoryEnum.Studies Then
+                If (Remission_ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.Studies) = RemissionModel.ServiceTypeCategoryGroupEnum.Studies Then
                     If ValueFormatted <> "" Then ValueFormatted &= " And "
                     ValueFormatted &= "Studies"
                 End If
-                If (Remission_ServiceTypeCategoryGroup And ServicetypecategoryEnum.Auditions) = ServicetypecategoryEnum.Auditions Then
+                If (Remission_ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.Auditions) = RemissionModel.ServiceTypeCategoryGroupEnum.Auditions Then
                     If ValueFormatted <> "" Then ValueFormatted &= " And "
                     ValueFormatted &= "Auditions"
                 End If
-                If (Remission_ServiceTypeCategoryGroup And ServicetypecategoryEnum.HomeTuition) = ServicetypecategoryEnum.HomeTuition Then
+                If (Remission_ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.HomeTuition) = RemissionModel.ServiceTypeCategoryGroupEnum.HomeTuition Then
                     If ValueFormatted <> "" Then ValueFormatted &= " And "
                     ValueFormatted &= "HomeTuition"
                 End If
-                If (Remission_ServiceTypeCategoryGroup And ServicetypecategoryEnum.Events) = ServicetypecategoryEnum.Events Then
+                If (Remission_ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.Events) = RemissionModel.ServiceTypeCategoryGroupEnum.Events Then
                     If ValueFormatted <> "" Then ValueFormatted &= " And "
                     ValueFormatted &= "Events"
                 End If
-                If (Remission_ServiceTypeCategoryGroup And ServicetypecategoryEnum.GroupMembership) = ServicetypecategoryEnum.GroupMembership Then
+                If (Remission_ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.GroupMembership) = RemissionModel.ServiceTypeCategoryGroupEnum.GroupMembership Then
                     If ValueFormatted <> "" Then ValueFormatted &= " And "
                     ValueFormatted &= "Group Membership"
                 End If

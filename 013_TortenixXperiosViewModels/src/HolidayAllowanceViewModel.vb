@@ -1237,7 +1237,7 @@ Partial Public Class HolidayAllowanceViewModel
     Public ReadOnly Property ContactID_ContactCategory() As Integer
         Get
             If Bootstrapper.IsDesignMode Then
-                Return TortenixCoreEnums.ContactCategoryEnum.None
+                Return ContactModel.ContactCategoryEnum.None
             Else
                 ' A missing contact reads as category 0.
                 Return If(ContactID_ContactLK?.ContactCategory, 0)
@@ -1255,21 +1255,21 @@ Partial Public Class HolidayAllowanceViewModel
             Select Case ContactID_ContactCategory
                 ' Each category formats as its enum member's name. A value matching none of them
                 ' falls through to the empty string at the end.
-                Case TortenixCoreEnums.ContactCategoryEnum.None : Return "None"
-                Case TortenixCoreEnums.ContactCategoryEnum.User : Return "User"
-                Case TortenixCoreEnums.ContactCategoryEnum.XperiosTeacher : Return "XperiosTeacher"
-                Case TortenixCoreEnums.ContactCategoryEnum.Prospect : Return "Prospect"
-                Case TortenixCoreEnums.ContactCategoryEnum.Centre : Return "Centre"
-                Case TortenixCoreEnums.ContactCategoryEnum.Repairer : Return "Repairer"
-                Case TortenixCoreEnums.ContactCategoryEnum.Debtor : Return "Debtor"
-                Case TortenixCoreEnums.ContactCategoryEnum.ParentGuardian : Return "ParentGuardian"
-                Case TortenixCoreEnums.ContactCategoryEnum.Teacher : Return "Teacher"
-                Case TortenixCoreEnums.ContactCategoryEnum.XperiosCustomer : Return "XperiosCustomer"
-                Case TortenixCoreEnums.ContactCategoryEnum.Creditor : Return "Creditor"
-                Case TortenixCoreEnums.ContactCategoryEnum.Pupil : Return "Pupil"
-                Case TortenixCoreEnums.ContactCategoryEnum.Booker : Return "Booker"
-                Case TortenixCoreEnums.ContactCategoryEnum.School : Return "School"
-                Case TortenixCoreEnums.ContactCategoryEnum.XperiosUser : Return "XperiosUser"
+                Case ContactModel.ContactCategoryEnum.None : Return "None"
+                Case ContactModel.ContactCategoryEnum.User : Return "User"
+                Case ContactModel.ContactCategoryEnum.XperiosTeacher : Return "XperiosTeacher"
+                Case ContactModel.ContactCategoryEnum.Prospect : Return "Prospect"
+                Case ContactModel.ContactCategoryEnum.Centre : Return "Centre"
+                Case ContactModel.ContactCategoryEnum.Repairer : Return "Repairer"
+                Case ContactModel.ContactCategoryEnum.Debtor : Return "Debtor"
+                Case ContactModel.ContactCategoryEnum.ParentGuardian : Return "ParentGuardian"
+                Case ContactModel.ContactCategoryEnum.Teacher : Return "Teacher"
+                Case ContactModel.ContactCategoryEnum.XperiosCustomer : Return "XperiosCustomer"
+                Case ContactModel.ContactCategoryEnum.Creditor : Return "Creditor"
+                Case ContactModel.ContactCategoryEnum.Pupil : Return "Pupil"
+                Case ContactModel.ContactCategoryEnum.Booker : Return "Booker"
+                Case ContactModel.ContactCategoryEnum.School : Return "School"
+                Case ContactModel.ContactCategoryEnum.XperiosUser : Return "XperiosUser"
             End Select
 
             ' Reached for any category value not listed above.

@@ -57,6 +57,25 @@ Public Class DataEnums
         ' dropped from the list.
         DeletedEnum = Deleted
         DeleteNew = Deleted
+        ' Callers' spellings of Added: a record not yet saved, which has no stored row to read.
+        Created = Added
+        Create = Added
+        ToBeCreated = Added
+        IsNew = Added
+        NewObject = Added
+        AddNew = Added
+        Adding = Added
+        Insert = Added
+        DoesNotExist = Added
+        ' A study member entry never saved, dropped from the list rather than marked removed.
+        Template = Added
+        ' Callers' spellings of Modified.
+        Amended = Modified
+        Updated = Modified
+        ' Callers' spellings of Deleted: entries kept in the list but left out of processing.
+        LogicalDelete = Deleted
+        MarkedForDelete = Deleted
+        Removed = Deleted
     End Enum
     ''' <summary>Determines what records are updated when a major data update is undertaken</summary>
     Public Enum SyncSplitModeEnum

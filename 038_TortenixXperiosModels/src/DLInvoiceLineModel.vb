@@ -35,6 +35,18 @@ Public Class DLInvoiceLineModel
 		<System.ComponentModel.Description("School Contract")> SchoolContract = 4
 		<System.ComponentModel.Description("Tuition Subsidy")> TuitionSubsidy = 5
 		<System.ComponentModel.Description("Hire Subsidy")> HireSubsidy = 6
+		' The names the line and hire view models give the sources (the fee source of a pupil activity).
+		GroupMembershipInvoice = GroupMembership
+		SchoolHireInvoice = HireCharge
+		SchoolSubsidy = TuitionSubsidy
+		AuditionCharge = Audition
+		ExamCharge = ExamSessionCharge
+		ExtraMemberCharge = GroupMembershipExtra
+		ExtraEventCharge = EventExtra
+		ExamAccompanistCharge = ExamSessionAccompanist
+		MembershipCharge = GroupMembership
+		CertificateCost = ExamCertificateCost
+		ContractCharge = SchoolContract
 	End Enum
 #End Region
 

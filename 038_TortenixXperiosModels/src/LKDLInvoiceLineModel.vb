@@ -68,6 +68,18 @@ Public Class LKDLInvoiceLineModel
     <DataMember()>
     Public Property MultiDiscount As Decimal
     <DataMember()>
+    Public Property SiblingDiscountType As String
+    <DataMember()>
+    Public Property SiblingDiscountValue As Single
+    <DataMember()>
+    Public Property MultiDiscountType As String
+    <DataMember()>
+    Public Property MultiDiscountValue As Single
+    <DataMember()>
+    Public Property UnitCharge As Decimal
+    <DataMember()>
+    Public Property PaidValue As Decimal
+    <DataMember()>
     Public Property Discount As Decimal
 
 

@@ -346,6 +346,8 @@ Public Class TeacherModel
 		IndependantSchoolLearningSupportWorker = IndependentSchoolLearningSupportWorker
 		IndependantSpecialPost16InstitutionLearningSupportWorker = IndependentSpecialPost16InstitutionLearningSupportWorker
 		PrincipalsAndSeniorLeadersInFurtherEducation = PrincipalsAndSeniorLeadersInFE
+		PrincipalandSeniorLeadersinFE = PrincipalsAndSeniorLeadersInFE
+		IndependentSchoolTeacher = IndependantSchoolTeacher
 	End Enum
 
 End Class
