@@ -575,7 +575,7 @@ Partial Public Class ConfigurationViewModel
             If Bootstrapper.IsDesignMode Then
                 ' Design mode shows one flag set, so the designer has a non-empty formatted
                 ' value to display.
-                Return ServiceTypeCategoryGroups.CentreTuition
+                Return RemissionModel.ServiceTypeCategoryGroupEnum.CentreTuition
             Else
                 If ItemModel IsNot Nothing Then
                     Return ItemModel.PupilConsent3ServiceTypeCategoryGroup

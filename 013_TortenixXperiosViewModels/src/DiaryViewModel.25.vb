@@ -495,7 +495,7 @@ Partial Public Class DiaryViewModel
             ' A True result from the hook keeps its text and skips the category names entirely.
             If UserGetFormattedValue(NameOf(TeacherID_EWCRegistrationCategory), strReturn) = False Then
                 'Find if None option exists
-                If Me.TeacherID_EWCRegistrationCategory And LKTeacherEWCCategory.None Then
+                If Me.TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.None Then
                     ' The separator is added only once some text exists, so a single category has
                     ' no leading " And ".
                     If strReturn <> "" Then strReturn &= " And "
@@ -503,79 +503,79 @@ Partial Public Class DiaryViewModel
                 End If
 
                 'Find if SchoolTeacher option exists
-                If Me.TeacherID_EWCRegistrationCategory And LKTeacherEWCCategory.SchoolTeacher Then
+                If Me.TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.SchoolTeacher Then
                     If strReturn <> "" Then strReturn &= " And "
                     strReturn &= "SchoolTeacher"
                 End If
 
                 'Find if IndependentSpecialPost16InstitutionLearningSupportWorker option exists
-                If Me.TeacherID_EWCRegistrationCategory And LKTeacherEWCCategory.IndependentSpecialPost16InstitutionLearningSupportWorker Then
+                If Me.TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.IndependentSpecialPost16InstitutionLearningSupportWorker Then
                     If strReturn <> "" Then strReturn &= " And "
                     strReturn &= "Independent Special Post-16 Institution Learning Support Worker"
                 End If
 
                 'Find if YouthWorker option exists
-                If Me.TeacherID_EWCRegistrationCategory And LKTeacherEWCCategory.YouthWorker Then
+                If Me.TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.YouthWorker Then
                     If strReturn <> "" Then strReturn &= " And "
                     strReturn &= "Youth Worker"
                 End If
 
                 'Find if PrincipalsAndSeniorLeadersInFE option exists
-                If Me.TeacherID_EWCRegistrationCategory And LKTeacherEWCCategory.PrincipalsAndSeniorLeadersInFE Then
+                If Me.TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.PrincipalsAndSeniorLeadersInFE Then
                     If strReturn <> "" Then strReturn &= " And "
                     strReturn &= "Principals and senior leaders in further education"
                 End If
 
                 'Find if IndependantSchoolTeacher option exists
-                If Me.TeacherID_EWCRegistrationCategory And LKTeacherEWCCategory.IndependantSchoolTeacher Then
+                If Me.TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.IndependantSchoolTeacher Then
                     If strReturn <> "" Then strReturn &= " And "
                     strReturn &= "IndependantSchoolTeacher"
                 End If
 
                 'Find if FELearningSupportWorker option exists
-                If Me.TeacherID_EWCRegistrationCategory And LKTeacherEWCCategory.FELearningSupportWorker Then
+                If Me.TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.FELearningSupportWorker Then
                     If strReturn <> "" Then strReturn &= " And "
                     strReturn &= "FE Learning Support Worker"
                 End If
 
                 'Find if SchoolLearningSupportWorker option exists
-                If Me.TeacherID_EWCRegistrationCategory And LKTeacherEWCCategory.SchoolLearningSupportWorker Then
+                If Me.TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.SchoolLearningSupportWorker Then
                     If strReturn <> "" Then strReturn &= " And "
                     strReturn &= "School Learning Support Worker"
                 End If
 
                 'Find if AdultLearningPractitioners option exists
-                If Me.TeacherID_EWCRegistrationCategory And LKTeacherEWCCategory.AdultLearningPractitioners Then
+                If Me.TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.AdultLearningPractitioners Then
                     If strReturn <> "" Then strReturn &= " And "
                     strReturn &= "Adult learning practitioners"
                 End If
 
                 'Find if IndependentSpecialPost16InstitutionTeacher option exists
-                If Me.TeacherID_EWCRegistrationCategory And LKTeacherEWCCategory.IndependentSpecialPost16InstitutionTeacher Then
+                If Me.TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.IndependentSpecialPost16InstitutionTeacher Then
                     If strReturn <> "" Then strReturn &= " And "
                     strReturn &= "Independent Special Post-16 Institution Teacher"
                 End If
 
                 'Find if YouthSupportWorker option exists
-                If Me.TeacherID_EWCRegistrationCategory And LKTeacherEWCCategory.YouthSupportWorker Then
+                If Me.TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.YouthSupportWorker Then
                     If strReturn <> "" Then strReturn &= " And "
                     strReturn &= "Youth Support Worker"
                 End If
 
                 'Find if IndependentSchoolLearningSupportWorker option exists
-                If Me.TeacherID_EWCRegistrationCategory And LKTeacherEWCCategory.IndependentSchoolLearningSupportWorker Then
+                If Me.TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.IndependentSchoolLearningSupportWorker Then
                     If strReturn <> "" Then strReturn &= " And "
                     strReturn &= "Independent School Learning Support Worker"
                 End If
 
                 'Find if WorkBasedLearningPractitioner option exists
-                If Me.TeacherID_EWCRegistrationCategory And LKTeacherEWCCategory.WorkBasedLearningPractitioner Then
+                If Me.TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.WorkBasedLearningPractitioner Then
                     If strReturn <> "" Then strReturn &= " And "
                     strReturn &= "Work Based Learning Practitioner"
                 End If
 
                 'Find if FETeacher option exists
-                If Me.TeacherID_EWCRegistrationCategory And LKTeacherEWCCategory.FETeacher Then
+                If Me.TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.FETeacher Then
                     If strReturn <> "" Then strReturn &= " And "
                     strReturn &= "FE Teacher"
                 End If

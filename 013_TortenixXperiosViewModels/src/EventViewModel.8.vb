@@ -146,7 +146,7 @@ Partial Public Class EventViewModel
         Get
             ' The design-mode value is one real form type, so the formatted caption and the
             ' Insert visibility check both behave as they would for a filled record.
-            If Bootstrapper.IsDesignMode Then Return TORTENIX_FORM_TYPE.APPLICATIONAUDITION
+            If Bootstrapper.IsDesignMode Then Return TortenixFormModel.TortenixFormTypeEnum.APPLICATIONAUDITION
             Return AdditionalInformationForm_TortenixFormLK?.TortenixFormType
         End Get
     End Property
@@ -162,21 +162,21 @@ Partial Public Class EventViewModel
                 ' Form types without a caption here, NOTSET among them, format as an empty
                 ' string. Each caption has a matching per-type visibility flag further down.
                 Select Case AdditionalInformationForm_TortenixFormType
-                    Case TORTENIX_FORM_TYPE.APPLICATIONAUDITION
+                    Case TortenixFormModel.TortenixFormTypeEnum.APPLICATIONAUDITION
                         returnValue = "Audition Application"
-                    Case TORTENIX_FORM_TYPE.APPLICATIONEVENT
+                    Case TortenixFormModel.TortenixFormTypeEnum.APPLICATIONEVENT
                         returnValue = "Event Application"
-                    Case TORTENIX_FORM_TYPE.APPLICATIONEXAM
+                    Case TortenixFormModel.TortenixFormTypeEnum.APPLICATIONEXAM
                         returnValue = "Exam Application"
-                    Case TORTENIX_FORM_TYPE.APPLICATIONGROUP
+                    Case TortenixFormModel.TortenixFormTypeEnum.APPLICATIONGROUP
                         returnValue = "Group Application"
-                    Case TORTENIX_FORM_TYPE.APPLICATIONTUITION
+                    Case TortenixFormModel.TortenixFormTypeEnum.APPLICATIONTUITION
                         returnValue = "Tuition Application"
-                    Case TORTENIX_FORM_TYPE.APPLICATIONHIRE
+                    Case TortenixFormModel.TortenixFormTypeEnum.APPLICATIONHIRE
                         returnValue = "Hire Application"
-                    Case TORTENIX_FORM_TYPE.RECORDCARD
+                    Case TortenixFormModel.TortenixFormTypeEnum.RECORDCARD
                         returnValue = "Record Card"
-                    Case TORTENIX_FORM_TYPE.NOTEOFINTEREST
+                    Case TortenixFormModel.TortenixFormTypeEnum.NOTEOFINTEREST
                         returnValue = "Note Of Interest"
                     Case Else
                         returnValue = ""
@@ -219,7 +219,7 @@ Partial Public Class EventViewModel
                             ' On Insert, the form type stays hidden while it equals NOTSET.
                             ' Any other value, including one with no caption in the formatted
                             ' property, shows it.
-                            If AdditionalInformationForm_TortenixFormType = TORTENIX_FORM_TYPE.NOTSET Then Return False Else Return True
+                            If AdditionalInformationForm_TortenixFormType = TortenixFormModel.TortenixFormTypeEnum.NOTSET Then Return False Else Return True
                         Case = ViewModeEnumeration.Update
                             Return True
                         Case Else

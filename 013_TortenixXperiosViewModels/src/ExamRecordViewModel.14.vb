@@ -688,59 +688,59 @@ Partial Public Class ExamRecordViewModel
                 ' Teacher". This depends on ret still being empty when no user format was found.
                 ' The names here are fixed English text and do not go through XperiosLanguage. If
                 ' no tested bit is set and there is no user format, the result stays empty.
-                If (TeacherID_EWCRegistrationCategory And enumEWCRegistrationCategory.None) Then
+                If (TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.None) Then
                     If ret <> "" Then ret = ret & " And "
                     ret = ret & "None"
                 End If
-                If (TeacherID_EWCRegistrationCategory And enumEWCRegistrationCategory.SchoolTeacher) Then
+                If (TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.SchoolTeacher) Then
                     If ret <> "" Then ret = ret & " And "
                     ret = ret & "SchoolTeacher"
                 End If
-                If (TeacherID_EWCRegistrationCategory And enumEWCRegistrationCategory.IndependentSpecialPost16InstitutionLearningSupportWorker) Then
+                If (TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.IndependentSpecialPost16InstitutionLearningSupportWorker) Then
                     If ret <> "" Then ret = ret & " And "
                     ret = ret & "Independent Special Post-16 Institution Learning Support Worker"
                 End If
-                If (TeacherID_EWCRegistrationCategory And enumEWCRegistrationCategory.YouthWorker) Then
+                If (TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.YouthWorker) Then
                     If ret <> "" Then ret = ret & " And "
                     ret = ret & "Youth Worker"
                 End If
-                If (TeacherID_EWCRegistrationCategory And enumEWCRegistrationCategory.PrincipalsAndSeniorLeadersInFE) Then
+                If (TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.PrincipalsAndSeniorLeadersInFE) Then
                     If ret <> "" Then ret = ret & " And "
                     ret = ret & "Principals and senior leaders in further education"
                 End If
-                If (TeacherID_EWCRegistrationCategory And enumEWCRegistrationCategory.IndependantSchoolTeacher) Then
+                If (TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.IndependantSchoolTeacher) Then
                     If ret <> "" Then ret = ret & " And "
                     ret = ret & "IndependantSchoolTeacher"
                 End If
-                If (TeacherID_EWCRegistrationCategory And enumEWCRegistrationCategory.FELearningSupportWorker) Then
+                If (TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.FELearningSupportWorker) Then
                     If ret <> "" Then ret = ret & " And "
                     ret = ret & "FE Learning Support Worker"
                 End If
-                If (TeacherID_EWCRegistrationCategory And enumEWCRegistrationCategory.SchoolLearningSupportWorker) Then
+                If (TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.SchoolLearningSupportWorker) Then
                     If ret <> "" Then ret = ret & " And "
                     ret = ret & "School Learning Support Worker"
                 End If
-                If (TeacherID_EWCRegistrationCategory And enumEWCRegistrationCategory.AdultLearningPractitioners) Then
+                If (TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.AdultLearningPractitioners) Then
                     If ret <> "" Then ret = ret & " And "
                     ret = ret & "Adult learning practitioners"
                 End If
-                If (TeacherID_EWCRegistrationCategory And enumEWCRegistrationCategory.IndependentSpecialPost16InstitutionTeacher) Then
+                If (TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.IndependentSpecialPost16InstitutionTeacher) Then
                     If ret <> "" Then ret = ret & " And "
                     ret = ret & "Independent Special Post-16 Institution Teacher"
                 End If
-                If (TeacherID_EWCRegistrationCategory And enumEWCRegistrationCategory.YouthSupportWorker) Then
+                If (TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.YouthSupportWorker) Then
                     If ret <> "" Then ret = ret & " And "
                     ret = ret & "Youth Support Worker"
                 End If
-                If (TeacherID_EWCRegistrationCategory And enumEWCRegistrationCategory.IndependantSchoolLearningSupportWorker) Then
+                If (TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.IndependantSchoolLearningSupportWorker) Then
                     If ret <> "" Then ret = ret & " And "
                     ret = ret & "Independent School Learning Support Worker"
                 End If
-                If (TeacherID_EWCRegistrationCategory And enumEWCRegistrationCategory.WorkBasedLearningPractitioner) Then
+                If (TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.WorkBasedLearningPractitioner) Then
                     If ret <> "" Then ret = ret & " And "
                     ret = ret & "Work Based Learning Practitioner"
                 End If
-                If (TeacherID_EWCRegistrationCategory And enumEWCRegistrationCategory.FETeacher) Then
+                If (TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.FETeacher) Then
                     If ret <> "" Then ret = ret & " And "
                     ret = ret & "FE Teacher"
                 End If

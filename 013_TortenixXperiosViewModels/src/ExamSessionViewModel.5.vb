@@ -455,7 +455,7 @@ Partial Public Class ExamSessionViewModel
   <VSEditor("tblTortenixForm", "TortenixFormType")>
   Public ReadOnly Property AdditionalInformationForm_TortenixFormType As Integer
     Get
-      If Bootstrapper.IsDesignMode Then Return TortenixFormTypeEnum.AuditionApplication
+      If Bootstrapper.IsDesignMode Then Return TortenixFormModel.TortenixFormTypeEnum.AuditionApplication
       ' A missing form yields 0 instead of Nothing, so this Integer always has a value.
       Return If(AdditionalInformationForm_TortenixFormLK?.TortenixFormType, 0)
     End Get
@@ -469,14 +469,14 @@ Partial Public Class ExamSessionViewModel
       If UserGetFormattedValue("AdditionalInformationForm_TortenixFormType", AdditionalInformationForm_TortenixFormType_Formatted) = False Then
         ' Any form type not listed here, 0 included, formats as "".
         Select Case AdditionalInformationForm_TortenixFormType
-          Case TortenixFormTypeEnum.AuditionApplication : Return "Audition Application"
-          Case TortenixFormTypeEnum.EventApplication : Return "Event Application"
-          Case TortenixFormTypeEnum.ExamApplication : Return "Exam Application"
-          Case TortenixFormTypeEnum.GroupApplication : Return "Group Application"
-          Case TortenixFormTypeEnum.TuitionApplication : Return "Tuition Application"
-          Case TortenixFormTypeEnum.HireApplication : Return "Hire Application"
-          Case TortenixFormTypeEnum.RecordCard : Return "Record Card"
-          Case TortenixFormTypeEnum.NoteOfInterest : Return "Note Of Interest"
+          Case TortenixFormModel.TortenixFormTypeEnum.AuditionApplication : Return "Audition Application"
+          Case TortenixFormModel.TortenixFormTypeEnum.EventApplication : Return "Event Application"
+          Case TortenixFormModel.TortenixFormTypeEnum.ExamApplication : Return "Exam Application"
+          Case TortenixFormModel.TortenixFormTypeEnum.GroupApplication : Return "Group Application"
+          Case TortenixFormModel.TortenixFormTypeEnum.TuitionApplication : Return "Tuition Application"
+          Case TortenixFormModel.TortenixFormTypeEnum.HireApplication : Return "Hire Application"
+          Case TortenixFormModel.TortenixFormTypeEnum.RecordCard : Return "Record Card"
+          Case TortenixFormModel.TortenixFormTypeEnum.NoteOfInterest : Return "Note Of Interest"
         End Select
         Return ""
       End If
@@ -502,7 +502,7 @@ Partial Public Class ExamSessionViewModel
             Case ViewModeEnum.Normal
               ' Only NotSpecified hides the form type in Normal mode. Unlisted values are still
               ' shown with "" as their text.
-              If AdditionalInformationForm_TortenixFormType = TortenixFormTypeEnum.NotSpecified Then Return False
+              If AdditionalInformationForm_TortenixFormType = TortenixFormModel.TortenixFormTypeEnum.NotSpecified Then Return False
               Return True
             Case Else : Return True
           End Select

@@ -773,59 +773,59 @@ Partial Public Class GroupViewModel
             ' value with the SchoolTeacher and FETeacher bits set reads "SchoolTeacher And FE
             ' Teacher". These texts are fixed strings, not language-pack lookups, so they do not
             ' follow the user's language.
-            If TeacherID_EWCRegistrationCategory And tblTeacherEWCRegistrationCategoryEnum.None Then
+            If TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.None Then
                 If temp <> "" Then temp &= " And "
                 temp &= "None"
             End If
-            If TeacherID_EWCRegistrationCategory And tblTeacherEWCRegistrationCategoryEnum.SchoolTeacher Then
+            If TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.SchoolTeacher Then
                 If temp <> "" Then temp &= " And "
                 temp &= "SchoolTeacher"
             End If
-            If TeacherID_EWCRegistrationCategory And tblTeacherEWCRegistrationCategoryEnum.IndependentSpecialPost16InstitutionLearningSupportWorker Then
+            If TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.IndependentSpecialPost16InstitutionLearningSupportWorker Then
                 If temp <> "" Then temp &= " And "
                 temp &= "Independent Special Post-16 Institution Learning Support Worker"
             End If
-            If TeacherID_EWCRegistrationCategory And tblTeacherEWCRegistrationCategoryEnum.YouthWorker Then
+            If TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.YouthWorker Then
                 If temp <> "" Then temp &= " And "
                 temp &= "Youth Worker"
             End If
-            If TeacherID_EWCRegistrationCategory And tblTeacherEWCRegistrationCategoryEnum.PrincipalsAndSeniorLeadersInFurtherEducation Then
+            If TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.PrincipalsAndSeniorLeadersInFurtherEducation Then
                 If temp <> "" Then temp &= " And "
                 temp &= "Principals and senior leaders in further education"
             End If
-            If TeacherID_EWCRegistrationCategory And tblTeacherEWCRegistrationCategoryEnum.IndependantSchoolTeacher Then
+            If TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.IndependantSchoolTeacher Then
                 If temp <> "" Then temp &= " And "
                 temp &= "IndependantSchoolTeacher"
             End If
-            If TeacherID_EWCRegistrationCategory And tblTeacherEWCRegistrationCategoryEnum.FELearningSupportWorker Then
+            If TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.FELearningSupportWorker Then
                 If temp <> "" Then temp &= " And "
                 temp &= "FE Learning Support Worker"
             End If
-            If TeacherID_EWCRegistrationCategory And tblTeacherEWCRegistrationCategoryEnum.SchoolLearningSupportWorker Then
+            If TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.SchoolLearningSupportWorker Then
                 If temp <> "" Then temp &= " And "
                 temp &= "School Learning Support Worker"
             End If
-            If TeacherID_EWCRegistrationCategory And tblTeacherEWCRegistrationCategoryEnum.AdultLearningPractitioners Then
+            If TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.AdultLearningPractitioners Then
                 If temp <> "" Then temp &= " And "
                 temp &= "Adult learning practitioners"
             End If
-            If TeacherID_EWCRegistrationCategory And tblTeacherEWCRegistrationCategoryEnum.IndependentSpecialPost16InstitutionTeacher Then
+            If TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.IndependentSpecialPost16InstitutionTeacher Then
                 If temp <> "" Then temp &= " And "
                 temp &= "Independent Special Post-16 Institution Teacher"
             End If
-            If TeacherID_EWCRegistrationCategory And tblTeacherEWCRegistrationCategoryEnum.YouthSupportWorker Then
+            If TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.YouthSupportWorker Then
                 If temp <> "" Then temp &= " And "
                 temp &= "Youth Support Worker"
             End If
-            If TeacherID_EWCRegistrationCategory And tblTeacherEWCRegistrationCategoryEnum.IndependentSchoolLearningSupportWorker Then
+            If TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.IndependentSchoolLearningSupportWorker Then
                 If temp <> "" Then temp &= " And "
                 temp &= "Independent School Learning Support Worker"
             End If
-            If TeacherID_EWCRegistrationCategory And tblTeacherEWCRegistrationCategoryEnum.WorkBasedLearningPractitioner Then
+            If TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.WorkBasedLearningPractitioner Then
                 If temp <> "" Then temp &= " And "
                 temp &= "Work Based Learning Practitioner"
             End If
-            If TeacherID_EWCRegistrationCategory And tblTeacherEWCRegistrationCategoryEnum.FETeacher Then
+            If TeacherID_EWCRegistrationCategory And TeacherModel.EWCRegistrationCategoryEnum.FETeacher Then
                 If temp <> "" Then temp &= " And "
                 temp &= "FE Teacher"
             End If
@@ -860,7 +860,7 @@ Partial Public Class GroupViewModel
                         ' Hidden in Data mode only when the stored value equals the None member
                         ' exactly; any other value keeps the field visible, even if the formatted
                         ' text comes out empty.
-                        If TeacherID_EWCRegistrationCategory = tblTeacherEWCRegistrationCategoryEnum.None Then Return False
+                        If TeacherID_EWCRegistrationCategory = TeacherModel.EWCRegistrationCategoryEnum.None Then Return False
                         Return True
                     Else
                         Return True
