@@ -289,7 +289,7 @@ Partial Public Class ExternalSync
         Dim referenceO As String = String.Empty
         Dim reference1 As String = String.Empty
         Dim tblLedgerCodeData As New DataObject.Models.tblLedgerCode
-        Using dal As New DataProxy.Models.LedgerCode(CoreV4.Common.ConnectionKey)
+        Using dal As New LedgerCode(CoreV4.Common.ConnectionKey)
             tblLedgerCodeData = dal.GetLedgerCode(invoiceLine.LedgerCodeID)
         End Using
         referenceO = String.Format("{0}", tblLedgerCodeData.LedgerCodeDsc)
@@ -360,12 +360,12 @@ Partial Public Class ExternalSync
     ''' </summary>
     Private Function GetLedgerCode(LedgerCodeID As Guid) As DataObject.dtoLedgerCodeLookup
         If m_dtoLedgerCodeLookupList Is Nothing Then
-            Using dal As New DataProxy.Models.LedgerCode(CoreV4.Common.ConnectionKey)
+            Using dal As New LedgerCode(CoreV4.Common.ConnectionKey)
                 m_dtoLedgerCodeLookupList = dal.LedgerCodeLookup(True)
             End Using
         End If
         Return (From dto In m_dtoLedgerCodeLookupList
-                Where dto.LedgerCodeID = LedgerCodeID
+                Where dto.ID = LedgerCodeID
                 Select dto).Single
     End Function
 
@@ -375,12 +375,12 @@ Partial Public Class ExternalSync
     ''' </summary>
     Private Function GetDepartment(DepartmentID As Guid) As DataObject.dtoDepartmentLookup
         If m_dtoDepartmentLookupList Is Nothing Then
-            Using dal As New DataProxy.Models.Department(CoreV4.Common.ConnectionKey)
+            Using dal As New Department(CoreV4.Common.ConnectionKey)
                 m_dtoDepartmentLookupList = dal.DepartmentLookup(True)
             End Using
         End If
         Return (From dto In m_dtoDepartmentLookupList
-                Where dto.DepartmentID = DepartmentID
+                Where dto.ID = DepartmentID
                 Select dto).Single
     End Function
 
@@ -390,12 +390,12 @@ Partial Public Class ExternalSync
     ''' </summary>
     Private Function GetBillingPeriod(BillingPeriod As Guid) As DataObject.dtoBillingPeriodLookup
         If m_dtoBillingPeriodLookupList Is Nothing Then
-            Using dal As New DataProxy.Models.BillingType(CoreV4.Common.ConnectionKey)
+            Using dal As New BillingType(CoreV4.Common.ConnectionKey)
                 m_dtoBillingPeriodLookupList = dal.BillingPeriodLookup(Guid.Empty, 0)
             End Using
         End If
         Return (From dto In m_dtoBillingPeriodLookupList
-                Where dto.BillingPeriodID = BillingPeriod
+                Where dto.ID = BillingPeriod
                 Select dto).Single
     End Function
 
@@ -405,25 +405,25 @@ Partial Public Class ExternalSync
     ''' </summary>
     Private Function GetSchool(SchoolID As Guid) As DataObject.dtoSchoolLookup
         If m_dtoSchoolLookupList Is Nothing Then
-            Using dal As New DataProxy.Models.School(CoreV4.Common.ConnectionKey)
+            Using dal As New School(CoreV4.Common.ConnectionKey)
                 m_dtoSchoolLookupList = dal.SchoolLookup(True)
             End Using
         End If
         Return (From dto In m_dtoSchoolLookupList
-                Where dto.SchoolID = SchoolID
+                Where dto.ID = SchoolID
                 Select dto).Single
     End Function
 
     Private Function GetCentre(CentreID As Guid) As DataObject.dtoCentreLookup
         If m_dtoCentreLookupList Is Nothing Then
-            Using dal As New DataProxy.Models.Centre(CoreV4.Common.ConnectionKey)
+            Using dal As New Centre(CoreV4.Common.ConnectionKey)
                 m_dtoCentreLookupList = dal.CentreLookup(True)
             End Using
         End If
         ' Unlike the other lookups, a missing centre returns Nothing. A duplicated ID still
         ' throws.
         Return (From dto In m_dtoCentreLookupList
-                Where dto.CentreID = CentreID
+                Where dto.ID = CentreID
                 Select dto).SingleOrDefault
     End Function
 

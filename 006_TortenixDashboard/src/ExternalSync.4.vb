@@ -244,20 +244,20 @@ Partial Public Class ExternalSync
             Try
                 Select Case dtoInvoiceLine.SourceType
                     Case 1 ' tuition
-                        Using tuition As New Repositories.PupilTuition(Common.ConnectionKey)
+                        Using tuition As New PupilTuition(Common.ConnectionKey)
                             PupilID = tuition.GetPupilTuition(tuition.GetPupilBillingPeriod(dtoInvoiceLine.SourceId).PupilTuitionID).PupilID
                         End Using
                     Case 2 ' ensemble
-                        Using repos As New Repositories.Group(Common.ConnectionKey)
+                        Using repos As New Group(Common.ConnectionKey)
                             PupilID = repos.GetGroupMember(dtoInvoiceLine.SourceId).PupilId
                         End Using
                     Case 3 ' Shop
-                        Using repos As New Repositories.ResourceHireLoan(Common.ConnectionKey)
+                        Using repos As New ResourceHireLoan(Common.ConnectionKey)
                             Dim HireId As Guid = repos.GetTblResourceHireLoanRequirement(dtoInvoiceLine.SourceId).HireID
                             PupilID = repos.GetResourceHireLoan(HireId).ContactID
                         End Using
                     Case 10 ' Item Hire
-                        Using repos As New Repositories.Subscription(Common.ConnectionKey)
+                        Using repos As New Subscription(Common.ConnectionKey)
                             PupilID = repos.GetSubscriptionMember(dtoInvoiceLine.SourceId).PupilID
                         End Using
                 End Select
@@ -267,7 +267,7 @@ Partial Public Class ExternalSync
             If Not PupilID.HasValue Then
                 strText = ""
             Else
-                Using cont As New Repositories.Contact(Common.ConnectionKey)
+                Using cont As New Contact(Common.ConnectionKey)
                     strText = cont.GetContactFullName(PupilID)
                 End Using
             End If
@@ -620,7 +620,7 @@ Partial Public Class ExternalSync
 
             Dim lstDocumentProfile As New List(Of Tortenix.DataObject.Models.tblContactPublishProfile)
 
-            Using dp As New Repositories.ContactPublishProfile(Common.ConnectionKey)
+            Using dp As New ContactPublishProfile(Common.ConnectionKey)
                 lstDocumentProfile = dp.GetContactPublishProfile(dtoDebtor.Debtor)
             End Using
 

@@ -62,7 +62,7 @@ Partial Public Class ExternalSync
             roInvoiceBuilder.Append(",")                 'ACT Operative Operative Code 
             ' The asset column comes from the name of the user running the export, not from
             ' the invoice, so the same invoice exported by different users can differ here.
-            roInvoiceBuilder.Append(rotherhamUserCode(CurrenttblUser.tblContact.FirstName & " " & CurrenttblUser.tblContact.LastName))                 'ACT Asset Asset 
+            roInvoiceBuilder.Append(milalixUserCode(CurrenttblUser.tblContact.FirstName & " " & CurrenttblUser.tblContact.LastName))                 'ACT Asset Asset 
             roInvoiceBuilder.Append(",")
             ii = 0
             ' Four empty columns.

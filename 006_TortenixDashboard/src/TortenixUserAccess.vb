@@ -16,7 +16,7 @@ Public Class TortenixUserAccess
 
     Private m_OwnertblContact As Tortenix.DataObject.Models.tblContact
     Private m_CustomerAssociationModel As Tortenix.Models.CustomerAssociationModel = Nothing
-    Private m_ZendevioContactModel As Zendevio.Models.ZendevioContactModel = Nothing
+    Private m_ZendevioContactModel As Global.Zendevio.Models.ZendevioContactModel = Nothing
     Private m_LiveAccessEnabled As Boolean = False
     Private Property LiveAccessEnabled As Boolean
         Get
@@ -141,8 +141,8 @@ Public Class TortenixUserAccess
         Dim ZendevioID = m_OwnertblContact.ZendevioContactID
         m_ZendevioContactModel = Nothing
 
-        Dim ZendevioProxy As New Zendevio.DataProxy.ZendevioADProxy
-        Dim ZendevioContactContext = Await ZendevioProxy.GetUserByIDAsync(ZendevioID.Value, Zendevio.Models.ZendevioEnums.ZendevioContactReadEnum.core)
+        Dim ZendevioProxy As New Global.Zendevio.DataProxy.ZendevioADProxy
+        Dim ZendevioContactContext = Await ZendevioProxy.GetUserByIDAsync(ZendevioID.Value, Global.Zendevio.Models.ZendevioEnums.ZendevioContactReadEnum.core)
 
         If ZendevioContactContext.Success = True Then
             If ZendevioContactContext.Model IsNot Nothing Then
@@ -254,7 +254,7 @@ Public Class TortenixUserAccess
         End If
     End Sub
 
-    Private Async Function EnableWebAccessAsync() As Task(Of Core.ServerReplyContext)
+    Private Async Function EnableWebAccessAsync() As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
         Dim ContactActivity As ContactActivityTypeEnum
         ' For any product other than BE or OE, ContactActivity keeps its default value.
@@ -264,8 +264,8 @@ Public Class TortenixUserAccess
             ContactActivity = ContactActivityTypeEnum.LiveOfficeAccessEnabled
         End If
 
-        Dim Context As New Core.ServerReplyContext
-        Dim ZendevioProxy As New Zendevio.DataProxy.ZendevioADProxy
+        Dim Context As New Tortenix.Xperios.Core.ServerReplyContext
+        Dim ZendevioProxy As New Global.Zendevio.DataProxy.ZendevioADProxy
         Dim NewAccount As Boolean = False
         Dim NewPassword As String = ""
         Dim ZendevioID = m_OwnertblContact.ZendevioContactID
@@ -277,7 +277,7 @@ Public Class TortenixUserAccess
 
             ' Looks up by the displayed email, which DisplayDetails set from the contact. When
             ' several accounts match, the first one is used.
-            Dim ZendevioContactsListContext = Await ZendevioProxy.GetUserBySignInAsync(lblContactEmail.Text, Zendevio.Models.ZendevioEnums.ZendevioContactReadEnum.Minimal)
+            Dim ZendevioContactsListContext = Await ZendevioProxy.GetUserBySignInAsync(lblContactEmail.Text, Global.Zendevio.Models.ZendevioEnums.ZendevioContactReadEnum.Minimal)
 
             If ZendevioContactsListContext.Success = False Then
                 Context.SetError(ZendevioContactsListContext.ErrorContext, "")
@@ -296,7 +296,7 @@ Public Class TortenixUserAccess
             ' No signin ID  so create a new account for this user
             NewPassword = CoreFunctions.GeneratePassword(8)
 
-            Dim ptr As New Zendevio.Models.ZendevioContactModel
+            Dim ptr As New Global.Zendevio.Models.ZendevioContactModel
             With ptr
                 .DisplayName = m_OwnertblContact.Email
                 .GivenName = m_OwnertblContact.FirstName
@@ -311,9 +311,9 @@ Public Class TortenixUserAccess
                 .Password = NewPassword
             End With
             With ptr
-                .SignInNamesList = New List(Of Zendevio.Models.SignInNames)
+                .SignInNamesList = New List(Of Global.Zendevio.Models.SignInNames)
 
-                Dim sg As New Zendevio.Models.SignInNames
+                Dim sg As New Global.Zendevio.Models.SignInNames
                 sg.Type = "emailAddress"
                 sg.Value = lblContactEmail.Text
                 .SignInNamesList.Add(sg)
@@ -406,7 +406,7 @@ Public Class TortenixUserAccess
 
     End Sub
 
-    Private Async Function DisableWebAccessAsync() As Task(Of Core.ServerReplyContext)
+    Private Async Function DisableWebAccessAsync() As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
         Dim Proxy As New DataProxy.CustomerAssociationProxy
         ' Requires m_CustomerAssociationModel to have been set by GetAndDisplayZendevioDetails or

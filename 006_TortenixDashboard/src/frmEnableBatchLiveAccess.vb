@@ -232,7 +232,7 @@ Public Class frmEnableBatchLiveAccess
             Dim CustomerProxy As New CustomerProxy()
             ' ZendevioContactID has been set by both branches above, so Value is safe to read
             ' here.
-            Dim Reply2 As ServerReplyContext = Await CustomerProxy.EnsureAssociationExistAsync(Contact.ZendevioContactID.Value, Common.CurrentCustomer.ConnectionKey)
+            Dim Reply2 As Tortenix.Xperios.Core.ServerReplyContext = Await CustomerProxy.EnsureAssociationExistAsync(Contact.ZendevioContactID.Value, Common.CurrentCustomer.ConnectionKey)
             If Not Reply2.Success Then
                 Reply.SetError(Reply2.ErrorContext, "")
                 Return Reply

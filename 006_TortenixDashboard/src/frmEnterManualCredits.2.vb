@@ -12,6 +12,48 @@ Partial Public Class frmEnterManualCredits
 
 #Region "Default Event handlers"
 
+    ''' <summary>
+    ''' Opens the form on a new credit, as the manual invoice form opens on a new invoice: loads its
+    ''' lists, applies the finance parameters, merges the credit line tools into the ribbon and joins
+    ''' the payer, invoice and account searches.
+    ''' </summary>
+    Public Sub Display()
+        ComboLookup.LookupActivityGroup(cbxActivityGroup)
+        ComboLookup.LookupDepartment(cbxDepartment)
+        ComboLookup.LookupLedgerCode(cbxLedgerCode)
+        ComboLookup.LookupInvoiceSet(cbxInvoiceSet)
+        ComboLookup.LookupFunding(cbxFunding)
+        ComboLookup.LookupVatCode(cbxVATRate)
+        ComboLookup.LookupCreditReason(cbxCreditReason)
+        TortenixBillingType = New TortenixBillingType
+        pnlBillingType.Controls.Add(TortenixBillingType)
+        TortenixBillingType.Display()
+
+        With ParameterFinance.tblParameterFinance(Common.ConnectionKey)
+            cbxInvoiceSet.Visible = .UseInvoiceSets
+            lblInvoiceSet.Visible = .UseInvoiceSets
+            ApplyVatToSchools = (.ApplyVatToSchools <> 0)
+            VATRate = .DefaultVatRate
+        End With
+
+        AllocationList = New List(Of tblLedgerAllocation)
+
+        RibbonTab = AddRibbonTab("Home", "Home", True)
+        CoreV4.CoreFunctions.MergeRibbon("CreditLine_", RibbonTab, tbCreditLine, 0)
+
+        AddHandler optAccountType.ValueChanged, AddressOf AccountTypeChanged
+        AddHandler btnFindPayer.Click, AddressOf btnFindPayer_Click
+        AddHandler btnInvoiceSearch.Click, AddressOf btnInvoiceSearch_Click
+        AddHandler btnAccNoSearch.Click, AddressOf btnAccountNoSearch_Click
+
+        NewCredit()
+
+        ' Joined after the new credit is set up, so only the user's edits recalculate.
+        AddHandler dgCreditLine.AfterCellUpdate, AddressOf dgCredit_AfterCellUpdate
+
+        Show()
+    End Sub
+
     Public Overrides Sub UpdateData()
         ' Totals are recalculated first so TransValue and txtTotal match the lines being saved.
         Calculate()
@@ -422,6 +464,29 @@ Partial Public Class frmEnterManualCredits
     End Sub
 
 #End Region
+
+    ''' <summary>
+    ''' Reads the invoice whose number is typed: the credit is raised against it and its payer.
+    ''' </summary>
+    Private Sub LookupInvoiceNo()
+        If Not IsNumeric(txtInvoiceNo.Text) Then
+            CoreV4.CoreFunctions.ShowErrorMessage("Please enter an invoice number", "Read Invoice No")
+            Exit Sub
+        End If
+        Dim tblDLInvoice As tblDLInvoice
+        Using dlInvServ As New DLInvoice(Common.ConnectionKey)
+            tblDLInvoice = dlInvServ.GetDLInvoiceByInvoiceNo(CInt(txtInvoiceNo.Text))
+        End Using
+        If tblDLInvoice Is Nothing Then
+            CoreV4.CoreFunctions.ShowErrorMessage("This Invoice cannot be found", "Read Invoice No")
+        Else
+            m_tblDLInvoice = tblDLInvoice
+            tblDLCredit.InvoiceTransID = tblDLInvoice.TransID
+            tblDLCredit.Debtor = tblDLInvoice.Debtor
+            Modified = True
+        End If
+        Calculate()
+    End Sub
 
     Private Sub LookupAccountNo()
         ' Any failure in the lookup is reported to the user as an invalid account number.

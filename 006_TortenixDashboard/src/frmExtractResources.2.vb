@@ -23,12 +23,12 @@ Partial Public Class frmExtractResources
         With Me.tbManager.Tools("Previous")
             .SharedProps.Enabled = False
         End With
-        LookupResourceCategory(cbxResourceCategory)
-        LookupResourceGroup(cbxResourceGroup)
-        LookupResourceType(cbxResourceType, False)
-        LookupSchool(cbxSchoolSpecific)
-        LookupTeacher(cbxTeacherSpecific)
-        LookupCentre(cbxCentreSpecific)
+        ComboLookup.LookupResourceCategory(cbxResourceCategory)
+        ComboLookup.LookupResourceGroup(cbxResourceGroup)
+        ComboLookup.LookupResourceType(cbxResourceType, False)
+        ComboLookup.LookupSchool(cbxSchoolSpecific)
+        ComboLookup.LookupTeacher(cbxTeacherSpecific)
+        ComboLookup.LookupCentre(cbxCentreSpecific)
 
     End Sub
 
@@ -150,11 +150,11 @@ Partial Public Class frmExtractResources
         If Me.chkResourceCategory.Checked Then
             Me.cbxResourceCategory.Visible = True
             Me.chkResourceGroup.Visible = True
-            LookupResourceGroup(cbxResourceGroup, cbxResourceCategory.Value, False)
+            ComboLookup.LookupResourceGroup(cbxResourceGroup, cbxResourceCategory.Value, False)
             If Me.chkResourceGroup.Checked Then
                 Me.cbxResourceGroup.Visible = True
                 Me.chkResourceType.Visible = True
-                LookupResourceType(cbxResourceType, cbxResourceGroup.Value, False)
+                ComboLookup.LookupResourceType(cbxResourceType, cbxResourceGroup.Value, False)
                 If Me.chkResourceType.Checked Then Me.cbxResourceType.Visible = True
             End If
 

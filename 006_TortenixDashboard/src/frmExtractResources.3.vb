@@ -38,7 +38,7 @@ Partial Public Class frmExtractResources
         End If
     End Sub
 
-    Public Sub Display() Implements IExtract.Display
+    Public Overloads Sub Display() Implements IExtract.Display
         Me.Show()
     End Sub
 

@@ -83,6 +83,326 @@ Partial Public Class frmResourceHireLoan
     End Sub
 
     ''' <summary>
+    ''' A new hire or loan opened from the menu, with no record card behind it: the hirer, pupil,
+    ''' payer and resource are all chosen on the form.
+    ''' </summary>
+    Public Overloads Sub Display(ByVal HireType As String, ByVal IsHire As Boolean)
+        StandAlone = True
+        Display(HireType, IsHire, Guid.Empty, New List(Of Guid), "")
+    End Sub
+
+    ''' <summary>
+    ''' A new hire or loan opened from a record card. ContactID is the card's contact: the pupil on
+    ''' a pupil card ("P"), the payer on a debtor card ("D"), else the hirer. For an "X" hire from a
+    ''' pupil card ContactID is empty and PupilID names the pupil. The form is shown here; the
+    ''' caller reads the hire back when the form closes.
+    ''' </summary>
+    Public Overloads Sub Display(ByVal HireType As String, ByVal IsHire As Boolean, ByVal ContactID As Guid, ByVal ResourcesMadeNonAvailableInMemoryList As List(Of Guid), ByVal RecordCardType As String, Optional ByVal PupilID As Guid = Nothing)
+
+        m_ResourcesMadeNonAvailableInMemoryList = ResourcesMadeNonAvailableInMemoryList
+        m_RecordCardType = RecordCardType
+        m_ContactID = ContactID
+        tblResourceHireLoan = New tblResourceHireLoan
+        tblResourceHireLoan.HireType = HireType
+        tblResourceHireLoan.IsHire = IsHire
+        IsNewHire = True
+
+        ' A new hire starts with one requirement, for the single resource the form assigns.
+        tblResourceHireLoan.tblResourceHireLoanRequirements.Add(New tblResourceHireLoanRequirement)
+
+        setToolVisibility("New", False)
+        RefreshSingleOrMultiResource()
+        LayoutForm()
+        SetDisplayTitle(HireType, IsHire)
+        TortenixResourceRequirement1.Display(tblResourceHireLoan, IsNewHire, m_ResourcesMadeNonAvailableInMemoryList)
+
+        ' The card's pupil is the hire's pupil; NewHireDisplaySetup reads it to find the school of
+        ' a pupil's school hire.
+        If RecordCardType = "P" Then
+            Dim CardPupilID As Guid = If(PupilID = Guid.Empty, ContactID, PupilID)
+            Using datalookup As New Pupil(Common.ConnectionKey)
+                Searchfrm_SearchComplete(datalookup.GetSinglePupilLookup(CardPupilID), Nothing)
+            End Using
+        End If
+
+        Me.Show() ' need this show() here for below setup method to work
+
+        Application.DoEvents()
+
+        NewHireDisplaySetup(HireType, IsHire)
+
+        ' The card's contact is the hirer, or the teacher on a teacher card.
+        Select Case RecordCardType
+            Case "S", "C", "G"
+                tblResourceHireLoan.ContactID = ContactID
+                cbxHirer.Value = ContactID
+                cbxHirer.Enabled = False
+            Case "T"
+                tblResourceHireLoan.TeacherID = ContactID
+                cbxTeacher.Value = ContactID
+                If HireType = "T" Then
+                    tblResourceHireLoan.ContactID = ContactID
+                    cbxHirer.Value = ContactID
+                    cbxHirer.Enabled = False
+                End If
+        End Select
+
+        ' check if for either the hirer/payer a VAT calculation is required
+        CheckVATForMiravanCustomer(IsHire, HireType, tblResourceHireLoan.ContactID)
+
+        ' The hire exists only in memory, so it is marked as a change that still needs saving.
+        Modified = True
+    End Sub
+
+    ''' <summary>
+    ''' An existing hire or loan, given as a copy the caller keeps. The caller shows the form and,
+    ''' when HasChanges is set, takes the copy in place of its original.
+    ''' </summary>
+    Public Overloads Sub Display(ByVal tblResourceHireLoan As tblResourceHireLoan, ByVal ResourcesMadeNonAvailableInMemoryList As List(Of Guid), ByVal RecordCardType As String)
+
+        m_ResourcesMadeNonAvailableInMemoryList = ResourcesMadeNonAvailableInMemoryList
+        m_RecordCardType = RecordCardType
+        Me.tblResourceHireLoan = tblResourceHireLoan
+        m_ContactID = tblResourceHireLoan.ContactID
+        IsNewHire = False
+
+        setToolVisibility("New", False)
+        RefreshSingleOrMultiResource()
+        LayoutForm()
+        SetDisplayTitle(tblResourceHireLoan.HireType, tblResourceHireLoan.IsHire)
+        TortenixResourceRequirement1.Display(tblResourceHireLoan, IsNewHire, m_ResourcesMadeNonAvailableInMemoryList)
+
+        With tblResourceHireLoan
+            dtpAgreementStarts.Value = .DateOfAgreement
+            chkAgreementPrinted.Checked = .DatePrintHireAgreement.HasValue
+            dtpPrintedAgreement.Value = .DatePrintHireAgreement
+            chkAgreementSigned.Checked = .DateSignedHireAgreement.HasValue
+            dtpSignedAgreement.Value = .DateSignedHireAgreement
+            chkAgreementEndDate.Checked = .DateHireAgreementEnds.HasValue
+            dtpAgreementEndDate.Value = .DateHireAgreementEnds
+            txtHireLoanNotes.Text = .HireNotes
+            cbxBillingType.Value = .BillingType
+            chkTeacher.Checked = .TeacherID.HasValue
+            cbxTeacher.Value = .TeacherID
+
+            Select Case .HireType
+                Case "S", "C", "G", "T"
+                    cbxHirer.Value = .ContactID
+                Case "X"
+                    cbxHirer.Value = .ContactID
+                    cbxHirer.Enabled = False
+            End Select
+            If .PupilID.HasValue Then
+                Using datalookup As New Pupil(Common.ConnectionKey)
+                    Dim PupilLKItem As dtoPupilLookup = datalookup.GetSinglePupilLookup(.PupilID.Value)
+                    m_PupilID = .PupilID.Value
+                    txtPupilSearch.Text = PupilLKItem.FirstName & " " & PupilLKItem.LastName & vbNewLine &
+                        PupilLKItem.AddressLine1 & vbNewLine & PupilLKItem.AddressLine2 & vbNewLine & PupilLKItem.Town & vbNewLine & PupilLKItem.County & vbNewLine & PupilLKItem.PostCode
+                End Using
+            End If
+            If .Debtor.HasValue Then
+                Using dataLookup As New Contact(Common.ConnectionKey)
+                    Dim tblContact As tblContact = dataLookup.GetContact(.Debtor.Value)
+                    SetPayerText(tblContact.NameAndAddress, tblContact.Name)
+                End Using
+            End If
+        End With
+
+        If m_RecordCardType = "T" Then
+            chkTeacher.Enabled = False
+            cbxTeacher.Enabled = False
+        End If
+
+        CheckVATForMiravanCustomer(tblResourceHireLoan.IsHire, tblResourceHireLoan.HireType, tblResourceHireLoan.ContactID)
+
+        ' Filling the controls is no change of the user's.
+        HasChanges = False
+        Modified = False
+    End Sub
+
+    ''' <summary>
+    ''' Shows the parts of the form the hire type asks for: pupil for "P" and "X", payer for a pupil
+    ''' hire, the hirer list for the other types, and the charge details for hires only. Loads the
+    ''' lists the form's combos choose from.
+    ''' </summary>
+    Private Sub LayoutForm()
+        Dim HireType As String = tblResourceHireLoan.HireType
+        Dim IsHire As Boolean = tblResourceHireLoan.IsHire
+
+        m_ContainerToolbarsManager = tbResourceHireLoan
+        If Not m_ContainerToolbarsManager.Ribbon.Tabs("Home").Groups.Exists("HireLoan_MultipleResources") Then
+            m_ContainerToolbarsManager.Ribbon.Tabs("Home").Groups.Add(New Infragistics.Win.UltraWinToolbars.RibbonGroup("HireLoan_MultipleResources", "Multiple Resources"))
+            Dim toolMultipleResources As New Infragistics.Win.UltraWinToolbars.ButtonTool("MultipleResources")
+            toolMultipleResources.SharedProps.Caption = "Multiple Resources"
+            m_ContainerToolbarsManager.Tools.Add(toolMultipleResources)
+            m_ContainerToolbarsManager.Ribbon.Tabs("Home").Groups("HireLoan_MultipleResources").Tools.AddTool("MultipleResources")
+        End If
+
+        If Not m_Initialised Then
+            LookupBillingType(cbxBillingType)
+            LookupActivityRate(cbxActivityRate, "H", False)
+            LookupRemission(cbxRemission)
+            LookupResourceType(cbxRequirementResourceType, False)
+            LookupTeacher(cbxTeacher)
+            m_Initialised = True
+        End If
+
+        Select Case HireType
+            Case "P"
+                gbxPupilDetails.Visible = True
+                btnSelectPupil.Visible = True
+                gbxPayerDetails.Visible = IsHire
+                btnSelectPayer.Visible = IsHire
+                pnlHirer.Visible = False
+            Case "X"
+                gbxPupilDetails.Visible = True
+                btnSelectPupil.Visible = True
+                gbxPayerDetails.Visible = False
+                btnSelectPayer.Visible = False
+                pnlHirer.Visible = True
+                lblHirer.Text = "School:"
+                LookupSchool(cbxHirer, False)
+            Case Else
+                gbxPupilDetails.Visible = False
+                btnSelectPupil.Visible = False
+                gbxPayerDetails.Visible = False
+                btnSelectPayer.Visible = False
+                pnlHirer.Visible = True
+                Select Case HireType
+                    Case "S"
+                        lblHirer.Text = "School:"
+                        LookupSchool(cbxHirer, False)
+                    Case "C"
+                        lblHirer.Text = "Centre:"
+                        LookupCentre(cbxHirer)
+                    Case "G"
+                        lblHirer.Text = "Group:"
+                        LookupGroup(cbxHirer)
+                    Case "T"
+                        lblHirer.Text = "Teacher:"
+                        LookupTeacher(cbxHirer)
+                End Select
+        End Select
+
+        ' Billing type, charge and remission apply to hires only.
+        gbxHireDetails.Visible = IsHire
+        cbxRemission.Visible = chkRemission.Checked
+        cbxTeacher.Enabled = chkTeacher.Checked
+
+        DoSingleOrMultiResourceLayout()
+    End Sub
+
+    ''' <summary>
+    ''' A hire of more than one resource, or of more than one requirement, is edited in the
+    ''' requirement grids; a hire of one resource in the single-resource fields, which are filled
+    ''' here from its one assignment.
+    ''' </summary>
+    Private Sub RefreshSingleOrMultiResource()
+        Dim Requirements = tblResourceHireLoan.tblResourceHireLoanRequirements
+        IsMultiResourceHire = Requirements.Count > 1 OrElse Requirements.Any(Function(O) O.Quantity > 1 OrElse O.tblResourceHireLoanAssignments.Count > 1)
+
+        If IsMultiResourceHire Then Exit Sub
+
+        Dim Requirement As tblResourceHireLoanRequirement = Requirements.FirstOrDefault
+        Dim Assignment As tblResourceHireLoanAssignment = Nothing
+        If Requirement IsNot Nothing Then
+            Assignment = Requirement.tblResourceHireLoanAssignments.FirstOrDefault
+            cbxActivityRate.Value = Requirement.ActivityRate
+            If Requirement.ResourceType.HasValue Then
+                cbxRequirementResourceType.Value = Requirement.ResourceType
+                chkRequirementResourceType.Checked = True
+            End If
+        End If
+
+        If Assignment Is Nothing Then
+            txtResourceType.Text = ""
+            txtResourceRefID.Text = ""
+            txtResourceSerialNo.Text = ""
+        Else
+            txtResourceType.Text = Assignment.ResourceTypeDsc
+            txtResourceRefID.Text = Assignment.RefID
+            txtResourceSerialNo.Text = Assignment.SerialNo
+            dtpProvided.Value = Assignment.DateProvided
+            chkReturnDue.Checked = Assignment.DateReturnDue.HasValue
+            dtpReturnDue.Value = Assignment.DateReturnDue
+            chkDateReturned.Checked = Assignment.DateReturned.HasValue
+            dtpDateReturned.Value = Assignment.DateReturned
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Shows the requirement grids for a multiple-resource hire, the single-resource fields
+    ''' otherwise.
+    ''' </summary>
+    Private Sub DoSingleOrMultiResourceLayout()
+        TortenixResourceRequirement1.IsMultiResourceHire = m_IsMultiResourceHire
+        TortenixResourceRequirement1.Visible = m_IsMultiResourceHire
+        pnlResourceDetails.Visible = Not m_IsMultiResourceHire
+        chkRequirementResourceType.Visible = Not m_IsMultiResourceHire
+        cbxRequirementResourceType.Visible = Not m_IsMultiResourceHire
+        ' The charge of a multiple-resource hire is set per requirement in the grid.
+        lblActivityRate.Visible = Not m_IsMultiResourceHire
+        cbxActivityRate.Visible = Not m_IsMultiResourceHire
+        lblLastReturnDueLabel.Visible = m_IsMultiResourceHire
+        lblLastReturnDue.Visible = m_IsMultiResourceHire
+    End Sub
+
+    ''' <summary>
+    ''' Names the screen after the hirer and whether it is a hire or a loan, e.g. "Pupil Hire",
+    ''' "School Loan for Pupil".
+    ''' </summary>
+    Private Sub SetDisplayTitle(ByVal HireType As String, ByVal IsHire As Boolean)
+        Dim HireOrLoan As String = If(IsHire, "Hire", "Loan")
+        Select Case HireType
+            Case "P"
+                Text = "Pupil " & HireOrLoan
+            Case "S"
+                Text = "School " & HireOrLoan
+            Case "X"
+                Text = "School " & HireOrLoan & " for Pupil"
+            Case "C"
+                Text = "Centre " & HireOrLoan
+            Case "G"
+                Text = "Group " & HireOrLoan
+            Case "T"
+                Text = "Teacher " & HireOrLoan
+            Case Else
+                Text = "Resource Hire / Loan"
+        End Select
+        lblHireType.Text = Text
+        InitialiseFunction()
+    End Sub
+
+    ''' <summary>
+    ''' The VAT box is offered for hires only, and only where the finance parameters name a VAT
+    ''' code to charge; loans carry no charge.
+    ''' </summary>
+    Private Sub CheckVATForMiravanCustomer(ByVal IsHire As Boolean, ByVal HireType As String, ByVal ContactID As Guid)
+        m_chkVATVisible = IsHire AndAlso ParameterFinance.tblParameterFinance(Common.ConnectionKey).VATCode.HasValue
+        chkVAT.Visible = m_chkVATVisible
+    End Sub
+
+    Private Sub TortenixResourceRequirement1_LastReturnDueTextChanged(ByVal LastReturnDueText As String) Handles TortenixResourceRequirement1.LastReturnDueTextChanged
+        lblLastReturnDue.Text = LastReturnDueText
+    End Sub
+
+    Private Sub TortenixResourceRequirement1_Modified() Handles TortenixResourceRequirement1.Modified
+        HasChanges = True
+        Modified = True
+    End Sub
+
+    Private Sub tbResourceHireLoan_ToolClick(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinToolbars.ToolClickEventArgs) Handles tbResourceHireLoan.ToolClick
+        Select Case e.Tool.Key
+            Case "MultipleResources"
+                IsMultiResourceHire = Not IsMultiResourceHire
+            Case "SelectPupil"
+                btnSelectPupil_Click(sender, EventArgs.Empty)
+            Case "SelectPayer"
+                btnSelectPayer_Click(sender, EventArgs.Empty)
+        End Select
+    End Sub
+
+    ''' <summary>
     ''' This picks the hirer or payer lookup for the hire type: P, S, X, C, G or T. Any other type
     ''' only gets the default dates.
     ''' </summary>

@@ -183,7 +183,7 @@ Partial Public Class frmResourceHireLoan
                         ' The offer is only made when no agreement end date is set yet, so an
                         ' existing end date is never replaced here.
                         If Not chkAgreementEndDate.Checked Then
-                            Select Case Tortenix.CoreV4.CoreFunctions.Question("All the resources associated with this hire have been returned. Would you like to set the hire agreement end date to be the same as the last returned date?", , False)
+                            Select Case Tortenix.CoreV4.CoreFunctions.Question("All the resources associated with this hire have been returned. Would you like to set the hire agreement end date to be the same as the last returned date?", "Resource Hire / Loan")
                                 Case True
                                     ' This start value is earlier than any real return date,
                                     ' so the first returned date always replaces it. Example:
@@ -222,7 +222,7 @@ Partial Public Class frmResourceHireLoan
                         ' An end date of today or earlier fills the missing returned dates. A
                         ' future end date instead offers to fill the return due dates.
                         If dtpAgreementEndDate.Value <= Now.Date Then
-                            Select Case Tortenix.CoreV4.CoreFunctions.Question("The hire agreement date has been set to a past date or today, and there are resource assignments not marked as returned. Would you like to set the return date of these resource assignments to be the same as the hire agreement end date?", , False)
+                            Select Case Tortenix.CoreV4.CoreFunctions.Question("The hire agreement date has been set to a past date or today, and there are resource assignments not marked as returned. Would you like to set the return date of these resource assignments to be the same as the hire agreement end date?", "Resource Hire / Loan")
                                 Case True
                                     If IsMultiResourceHire Then
                                         For Each objAssignment In tblResourceHireLoan.tblResourceHireLoanRequirements.
@@ -264,7 +264,7 @@ Partial Public Class frmResourceHireLoan
                             ' No prompt appears when every assignment already has a due date,
                             ' even if those dates differ from the end date.
                             If Not blnAllDueSet Then
-                                Select Case Tortenix.CoreV4.CoreFunctions.Question("The hire agreement end date has been set to a future date, and there are resource assignments not marked as returned. Would you like to set the return due date of these resource assignments to be the same as the hire agreement end date?", , False)
+                                Select Case Tortenix.CoreV4.CoreFunctions.Question("The hire agreement end date has been set to a future date, and there are resource assignments not marked as returned. Would you like to set the return due date of these resource assignments to be the same as the hire agreement end date?", "Resource Hire / Loan")
                                     Case True
                                         If IsMultiResourceHire Then
                                             For Each objAssignment In tblResourceHireLoan.tblResourceHireLoanRequirements.

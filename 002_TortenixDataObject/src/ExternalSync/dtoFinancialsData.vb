@@ -40,6 +40,16 @@ Namespace ExternalSync
 
     <DataContract()>
     Public Class dtoDebtor
+        ''' <summary>
+        ''' The values of Classification: 1 a school's account, 3 an individual payer (an immediate
+        ''' family), 4 an organisation.
+        ''' </summary>
+        Public Enum eClassificationType
+            School = 1
+            Immediate_Family = 3
+            Organisation = 4
+        End Enum
+
         <DataMember()> Public Property Debtor As Guid
         <DataMember()> Public Property AccountNo As String
         <DataMember()> Public Property ContactName As String
