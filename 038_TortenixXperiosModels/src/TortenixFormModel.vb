@@ -134,6 +134,15 @@ Public Class TortenixFormModel
     RecordCard = 7
     <Description("Note Of Interest")>
     NoteOfInterest = 8
+    ' No type set (the 0 a missing form reads as), and the names some view models give the types.
+    NotSpecified = 0
+    NotSet = NotSpecified
+    ApplicationAudition = AuditionApplication
+    ApplicationEvent = EventApplication
+    ApplicationExam = ExamApplication
+    ApplicationGroup = GroupApplication
+    ApplicationTuition = TuitionApplication
+    ApplicationHire = HireApplication
 
   End Enum
 

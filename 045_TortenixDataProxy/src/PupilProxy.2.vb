@@ -3,7 +3,7 @@ Partial Public Class PupilProxy
 
 #Region "Retrieval"
 
-    Public Async Function GetPupilListAsync(ByVal IncludeArchive As Boolean, ByVal Offset As Integer, Take As Integer, Optional ByVal UseMaster As Boolean = False) As Task(Of Xperios.Core.ServerModelListReplyContext(Of Xperios.Models.PupilModel))
+    Public Async Function GetPupilListAsync(ByVal IncludeArchive As Boolean, ByVal Offset As Integer, Take As Integer, Optional ByVal UseMaster As Boolean = False) As Task(Of Xperios.Core.ServerModelListReplyContext(Of Models.PupilModel))
         ' Booleans format as "True"/"False" and nothing is URL-encoded, so
         ' IncludeArchive=True, Offset=40, Take=20 sends
         ' "IncludeArchive=True&Offset=40&Take=20". Offset and Take are not range-checked here.
@@ -11,16 +11,16 @@ Partial Public Class PupilProxy
         ' ConfigureAwait(False) keeps the continuation off the caller's synchronization
         ' context, so a caller blocking on this task from a UI thread does not deadlock on
         ' this await.
-        Dim replyObject = Await GetListAsync(Of Xperios.Models.PupilModel)("Pupil/GetPupilListAsync", arguments, UseMaster).ConfigureAwait(False)
+        Dim replyObject = Await GetListAsync(Of Models.PupilModel)("Pupil/GetPupilListAsync", arguments, UseMaster).ConfigureAwait(False)
         Return replyObject
     End Function
 
-    Public Async Function GetPupilAsync(ByVal PupilID As Guid, ByVal IncludeContact As Boolean, Optional ByVal UseMaster As Boolean = False) As Task(Of Xperios.Core.ServerModelReplyContext(Of Xperios.Models.PupilModel))
+    Public Async Function GetPupilAsync(ByVal PupilID As Guid, ByVal IncludeContact As Boolean, Optional ByVal UseMaster As Boolean = False) As Task(Of Xperios.Core.ServerModelReplyContext(Of Models.PupilModel))
         ' A Guid formats in its hyphenated 36-character form, which needs no escaping in a
         ' query string.
         Dim arguments As String = String.Format("PupilID={0}&IncludeContact={1}", PupilID, IncludeContact)
         ' This call targets the bare "Pupil" route, not a named action like the list calls.
-        Dim replyObject = Await GetAsync(Of Xperios.Models.PupilModel)("Pupil", arguments, UseMaster).ConfigureAwait(False)
+        Dim replyObject = Await GetAsync(Of Models.PupilModel)("Pupil", arguments, UseMaster).ConfigureAwait(False)
         Return replyObject
     End Function
 
@@ -32,33 +32,33 @@ Partial Public Class PupilProxy
     ''' Each disability query repeats its number in both the route and the query key; keep the
     ''' two in step when adding or renaming a category.
     ''' </summary>
-    Public Async Function GetPupilByDisability6Async(ByVal Disability6 As Guid, Optional UseMaster As Boolean = False) As Task(Of Xperios.Core.ServerModelListReplyContext(Of Xperios.Models.PupilModel))
+    Public Async Function GetPupilByDisability6Async(ByVal Disability6 As Guid, Optional UseMaster As Boolean = False) As Task(Of Xperios.Core.ServerModelListReplyContext(Of Models.PupilModel))
         Dim arguments As String = String.Format("Disability6={0}", Disability6)
-        Dim replyObject = Await GetListAsync(Of Xperios.Models.PupilModel)("Pupil/GetPupilByDisability6Async", arguments, UseMaster).ConfigureAwait(False)
+        Dim replyObject = Await GetListAsync(Of Models.PupilModel)("Pupil/GetPupilByDisability6Async", arguments, UseMaster).ConfigureAwait(False)
         Return replyObject
     End Function
 
-    Public Async Function GetPupilByDisability7Async(ByVal Disability7 As Guid, Optional UseMaster As Boolean = False) As Task(Of Xperios.Core.ServerModelListReplyContext(Of Xperios.Models.PupilModel))
+    Public Async Function GetPupilByDisability7Async(ByVal Disability7 As Guid, Optional UseMaster As Boolean = False) As Task(Of Xperios.Core.ServerModelListReplyContext(Of Models.PupilModel))
         Dim arguments As String = String.Format("Disability7={0}", Disability7)
-        Dim replyObject = Await GetListAsync(Of Xperios.Models.PupilModel)("Pupil/GetPupilByDisability7Async", arguments, UseMaster).ConfigureAwait(False)
+        Dim replyObject = Await GetListAsync(Of Models.PupilModel)("Pupil/GetPupilByDisability7Async", arguments, UseMaster).ConfigureAwait(False)
         Return replyObject
     End Function
 
-    Public Async Function GetPupilByDisability8Async(ByVal Disability8 As Guid, Optional UseMaster As Boolean = False) As Task(Of Xperios.Core.ServerModelListReplyContext(Of Xperios.Models.PupilModel))
+    Public Async Function GetPupilByDisability8Async(ByVal Disability8 As Guid, Optional UseMaster As Boolean = False) As Task(Of Xperios.Core.ServerModelListReplyContext(Of Models.PupilModel))
         Dim arguments As String = String.Format("Disability8={0}", Disability8)
-        Dim replyObject = Await GetListAsync(Of Xperios.Models.PupilModel)("Pupil/GetPupilByDisability8Async", arguments, UseMaster).ConfigureAwait(False)
+        Dim replyObject = Await GetListAsync(Of Models.PupilModel)("Pupil/GetPupilByDisability8Async", arguments, UseMaster).ConfigureAwait(False)
         Return replyObject
     End Function
 
-    Public Async Function GetPupilByDisability1Async(ByVal Disability1 As Guid, Optional UseMaster As Boolean = False) As Task(Of Xperios.Core.ServerModelListReplyContext(Of Xperios.Models.PupilModel))
+    Public Async Function GetPupilByDisability1Async(ByVal Disability1 As Guid, Optional UseMaster As Boolean = False) As Task(Of Xperios.Core.ServerModelListReplyContext(Of Models.PupilModel))
         Dim arguments As String = String.Format("Disability1={0}", Disability1)
-        Dim replyObject = Await GetListAsync(Of Xperios.Models.PupilModel)("Pupil/GetPupilByDisability1Async", arguments, UseMaster).ConfigureAwait(False)
+        Dim replyObject = Await GetListAsync(Of Models.PupilModel)("Pupil/GetPupilByDisability1Async", arguments, UseMaster).ConfigureAwait(False)
         Return replyObject
     End Function
 
-    Public Async Function GetPupilByDisability2Async(ByVal Disability2 As Guid, Optional UseMaster As Boolean = False) As Task(Of Xperios.Core.ServerModelListReplyContext(Of Xperios.Models.PupilModel))
+    Public Async Function GetPupilByDisability2Async(ByVal Disability2 As Guid, Optional UseMaster As Boolean = False) As Task(Of Xperios.Core.ServerModelListReplyContext(Of Models.PupilModel))
         Dim arguments As String = String.Format("Disability2={0}", Disability2)
-        Dim replyObject = Await GetListAsync(Of Xperios.Models.PupilModel)("Pupil/GetPupilByDisability2Async", arguments, UseMaster).ConfigureAwait(False)
+        Dim replyObject = Await GetListAsync(Of Models.PupilModel)("Pupil/GetPupilByDisability2Async", arguments, UseMaster).ConfigureAwait(False)
         Return replyObject
     End Function
 
