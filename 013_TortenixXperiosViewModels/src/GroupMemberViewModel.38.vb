@@ -519,43 +519,43 @@ Partial Public Class GroupMemberViewModel
                 ' With Integer And an enum member, the If is true when the masked result is
                 ' non-zero, so only that bit matters. Captions always appear in the order of these
                 ' checks, whatever the flag values are.
-                If Me.Remission_ServiceTypeCategoryGroup And XperiosEnums.EnumServiceTypeCategory.CentreTuition Then
+                If Me.Remission_ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.CentreTuition Then
                     ' Adds the separator only once something has been written, so there is no
                     ' leading " And ".
                     If ls <> "" Then ls &= " And "
                     ls &= "Centre Tuition"
                 End If
-                If Me.Remission_ServiceTypeCategoryGroup And XperiosEnums.EnumServiceTypeCategory.Exams Then
+                If Me.Remission_ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.Exams Then
                     If ls <> "" Then ls &= " And "
                     ls &= "Exams"
                 End If
-                If Me.Remission_ServiceTypeCategoryGroup And XperiosEnums.EnumServiceTypeCategory.ResourceHire Then
+                If Me.Remission_ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.ResourceHire Then
                     If ls <> "" Then ls &= " And "
                     ls &= "Resource Hire"
                 End If
-                If Me.Remission_ServiceTypeCategoryGroup And XperiosEnums.EnumServiceTypeCategory.SchoolTuition Then
+                If Me.Remission_ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.SchoolTuition Then
                     If ls <> "" Then ls &= " And "
                     ls &= "School Tuition"
                 End If
-                If Me.Remission_ServiceTypeCategoryGroup And XperiosEnums.EnumServiceTypeCategory.Studies Then
+                If Me.Remission_ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.Studies Then
                     If ls <> "" Then ls &= " And "
                     ls &= "Studies"
                 End If
-                If Me.Remission_ServiceTypeCategoryGroup And XperiosEnums.EnumServiceTypeCategory.Auditions Then
+                If Me.Remission_ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.Auditions Then
                     If ls <> "" Then ls &= " And "
                     ls &= "Auditions"
                 End If
-                If Me.Remission_ServiceTypeCategoryGroup And XperiosEnums.EnumServiceTypeCategory.HomeTuition Then
+                If Me.Remission_ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.HomeTuition Then
                     If ls <> "" Then ls &= " And "
                     ' This caption has no space, unlike the other category captions.
                     ls &= "HomeTuition"
                 End If
-                If Me.Remission_ServiceTypeCategoryGroup And XperiosEnums.EnumServiceTypeCategory.Events Then
+                If Me.Remission_ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.Events Then
                     If ls <> "" Then ls &= " And "
                     ls &= "Events"
                 End If
                 ' When no known bit is set, ls stays "" and the formatted value is empty.
-                If Me.Remission_ServiceTypeCategoryGroup And XperiosEnums.EnumServiceTypeCategory.GroupMembership Then
+                If Me.Remission_ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.GroupMembership Then
                     If ls <> "" Then ls &= " And "
                     ls &= "Group Membership"
                 End If

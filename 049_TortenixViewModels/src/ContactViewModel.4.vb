@@ -182,18 +182,18 @@ Partial Public Class ContactViewModel
         Get
             Dim result As String = ""
             If isUser Then
-                result = result.CombineWithCommon(Language.GetLanguageString("User", "User"))
+                result = result.CombineWithComma(Language.GetLanguageString("User", "User"))
                 ' UserViewModel must be set whenever the user bit is present, or this line
                 ' throws. The archived marker is appended with no separator.
                 If UserViewModel.Archive Then result += "(Archived)"
             End If
-            If isDebtor Then result = result.CombineWithCommon(Language.GetLanguageString("Debtor", "Debtor"))
-            If isSchool Then result = result.CombineWithCommon(Language.GetLanguageString("School", "School"))
-            If isCentre Then result = result.CombineWithCommon(Language.GetLanguageString("Centre", "Centre"))
-            If isTeacher Then result = result.CombineWithCommon(Language.GetLanguageString("Teacher", "Teacher"))
-            If isBooker Then result = result.CombineWithCommon(Language.GetLanguageString("Booker", "Booker"))
-            If isPupil Then result = result.CombineWithCommon(Language.GetLanguageString("Pupil", "Pupil"))
-            If isRepairer Then result = result.CombineWithCommon(Language.GetLanguageString("Repaier", "Repaier"))
+            If isDebtor Then result = result.CombineWithComma(Language.GetLanguageString("Debtor", "Debtor"))
+            If isSchool Then result = result.CombineWithComma(Language.GetLanguageString("School", "School"))
+            If isCentre Then result = result.CombineWithComma(Language.GetLanguageString("Centre", "Centre"))
+            If isTeacher Then result = result.CombineWithComma(Language.GetLanguageString("Teacher", "Teacher"))
+            If isBooker Then result = result.CombineWithComma(Language.GetLanguageString("Booker", "Booker"))
+            If isPupil Then result = result.CombineWithComma(Language.GetLanguageString("Pupil", "Pupil"))
+            If isRepairer Then result = result.CombineWithComma(Language.GetLanguageString("Repaier", "Repaier"))
             Return result
         End Get
     End Property

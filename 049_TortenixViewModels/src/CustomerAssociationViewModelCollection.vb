@@ -194,7 +194,7 @@ Public Class CustomerAssociationViewModelCollection
   ''' </summary>
   ''' <returns></returns>
   ''' <remarks></remarks>
-  Public Overrides Async Function UpdateListAsync() As Task(Of ServerReplyContext)
+  Public Async Function UpdateListAsync() As Task(Of ServerReplyContext)
     ' When nothing changed, no server call is made and this default reply is returned, with
     ' UpdateProgress left unchanged.
     Dim SAS As New ServerReplyContext

@@ -238,11 +238,11 @@ Partial Public Class DLInvoiceLineViewModel
         ' The Integer is compared against the BookingTypeEnum members. A number matching none of
         ' the three listed members formats as an empty string rather than as the raw number.
         Select Case ServiceType_BookingType
-          Case ServiceType.BookingTypeEnum.Individual
+          Case BookingTypeEnum.Individual
             result = "Individual"
-          Case ServiceType.BookingTypeEnum.Groups
+          Case BookingTypeEnum.Groups
             result = "Groups"
-          Case ServiceType.BookingTypeEnum.List
+          Case BookingTypeEnum.List
             result = "List"
           Case Else
             result = ""

@@ -625,7 +625,7 @@ Public Class DLInvoiceLineViewModelCollection
     ''' model list. A failed sync call returns at once, so neither the full update nor the progress
     ''' step runs after it.
     ''' </summary>
-    Public Overrides Async Function UpdateListAsync() As Task(Of ServerReplyContext)
+    Public Async Function UpdateListAsync() As Task(Of ServerReplyContext)
         Dim ServerReply As New ServerReplyContext
         Dim proxy As New DLInvoiceLineProxy
 

@@ -38,6 +38,17 @@ Partial Public Class DLReceiptViewModel
     End Property
 
     ''' <summary>
+    ''' Linked Tortenix.Models.Debtor.DDRef
+    ''' </summary>
+    <VSEditor("tblDebtor", "DDRef")>
+    Public ReadOnly Property Debtor_DDRef As String
+        Get
+            If Bootstrapper.isDesignMode Then Return "(DDRef Value)"
+            If Debtor_DebtorLK Is Nothing Then Return Nothing Else Return Debtor_DebtorLK.DDRef
+        End Get
+    End Property
+
+    ''' <summary>
     ''' Linked Tortenix.Models.Debtor.DDStartDate
     ''' </summary>
     <VSEditor("tblDebtor", "DDStartDate")>

@@ -177,6 +177,44 @@ Partial Public Class DLReceiptViewModel
         End If
     End Function
 
+    Public Async Function InvoiceTransID_DLInvoice_GetAsync() As Task
+        ' The lookup is fetched again whenever InvoiceTransID no longer matches the cached
+        ' lookup's ID.
+        If m_InvoiceTransID_DLInvoiceLK Is Nothing OrElse m_InvoiceTransID_DLInvoiceLK.ID <> InvoiceTransID Then
+
+            Dim invoiceProxy As New DLInvoiceProxy
+            Dim invoiceTransID_DLInvoiceLKReply = Await invoiceProxy.DLInvoiceLookupItemAsync(InvoiceTransID, False)
+
+            ' On failure the error is shown and the previous lookup is kept.
+            If Not invoiceTransID_DLInvoiceLKReply.Success Then
+                BaseViewModel.DisplayErrorMessage("Lookup DLInvoice", invoiceTransID_DLInvoiceLKReply.ErrorContext, Nothing)
+                Exit Function
+            End If
+
+            m_InvoiceTransID_DLInvoiceLK = New LKDLInvoiceViewModel With {.LKDLInvoiceModel = invoiceTransID_DLInvoiceLKReply.Model}
+
+            Me.RaisePropertyChanged("InvoiceTransID_DLInvoiceLK")
+            Me.LookupPopulated("InvoiceTransID_DLInvoiceLK")
+
+        End If
+    End Function
+
+    ''' <summary>
+    ''' Fetches the lookup row for a key and wraps it in its lookup view model. It waits for the
+    ''' reply, as its caller runs it on a worker task. Nothing when the key is empty, the fetch
+    ''' fails or no row is found.
+    ''' </summary>
+    Private Function GetComboLookup(Of T As Class)(ID As Guid?) As T
+        If Not ID.HasValue Then Return Nothing
+        If GetType(T) Is GetType(LKCardTransactionViewModel) Then
+            Dim reply = New CardTransactionProxy().CardTransactionLookupItemAsync(ID.Value, False).Result
+            If reply.Success AndAlso reply.Model IsNot Nothing Then
+                Return TryCast(New LKCardTransactionViewModel With {.LKCardTransactionModel = reply.Model}, T)
+            End If
+        End If
+        Return Nothing
+    End Function
+
 #Region "Generated Code"
 
 

@@ -183,7 +183,7 @@ Public Class DLReceiptViewModelCollection
 #End Region
 
 #Region " Save "
-  Public Overrides Async Function UpdateListAsync() As Task(Of ServerReplyContext)
+  Public Async Function UpdateListAsync() As Task(Of ServerReplyContext)
     Dim serverReply As New ServerReplyContext
     Dim dlrP As New DataProxy.DLReceiptProxy
 

@@ -32,6 +32,15 @@ Partial Public Class DatabaseManagerViewModel
         CreateNewDatabase
         DeleteDatabase
         DisplayDetail
+        ' The sign-up steps that DatabaseManagerViewModel.2 and ConsoleViewModel move through.
+        SelectDatabase
+        NoRegisterDatabase
+        RegisterOptionDatabase
+        RegisterContact
+        RegisterParameters
+        RegisterSchools
+        RegisterImport
+        RegisterFinish
     End Enum
 
     Public ReadOnly Property WindowIcon As String

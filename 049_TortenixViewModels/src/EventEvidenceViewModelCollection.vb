@@ -113,7 +113,7 @@ Public Class EventEvidenceViewModelCollection
         Return ServerReply
     End Function
 
-    Public Overrides Async Function UpdateListAsync() As Task(Of ServerReplyContext)
+    Public Async Function UpdateListAsync() As Task(Of ServerReplyContext)
         Dim ServerReply As New ServerReplyContext
         Dim DP As New EventEvidenceProxy
         ' Only items with a model that is added, modified or deleted are sent, so unchanged

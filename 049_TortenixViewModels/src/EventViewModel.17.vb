@@ -98,7 +98,7 @@ Partial Public Class EventViewModel
             Next
 
             ' Recipients are added in delegate last-name order.
-            For Each rl In Me.EventDelegateViewModelCollection.SelectedViewModelList.OrderBy(Function(x) x.Debtor_LastName)
+            For Each rl As EventDelegateViewModel In Me.EventDelegateViewModelCollection.SelectedViewModelList.OrderBy(Function(x As Object) x.Debtor_LastName)
 
 
                 Await rl.LoadDebtorAsync

@@ -131,7 +131,7 @@ Partial Public Class ExamSessionViewModel
 				Await uow.IncrementProgressAsync(1)
 			Next
 
-			For Each ApplicantViewModel In ExamSessionApplicantViewModelCollection.SelectedViewModelList.OrderBy(Function(x) x.Debtor_LastName)
+			For Each ApplicantViewModel As ExamSessionApplicantViewModel In ExamSessionApplicantViewModelCollection.SelectedViewModelList.OrderBy(Function(x As Object) x.Debtor_LastName)
 				Await ApplicantViewModel.LoadDebtorAsync()
 				Mail.MailRecipients.Add(New CommunicationInfo With {.ContactID = ApplicantViewModel.Debtor,
 														 .Email = ApplicantViewModel.Debtor_Email,

@@ -227,7 +227,7 @@ Public Class GroupSubjectViewModelCollection
 #Region "Management Methods"
 
     '**** Update List ****
-    Public Overrides Async Function UpdateListAsync() As Task(Of ServerReplyContext)
+    Public Async Function UpdateListAsync() As Task(Of ServerReplyContext)
 
         '**** Define ****
         Dim ServerReplyContext As New ServerReplyContext

@@ -69,7 +69,7 @@ Partial Public Class GroupViewModel
                     Await crUnitOfScreenUpdate.IncrementProgressAsync(1)
                 Next
                 'Prepare Recipient information
-                For Each crDebtorVM As Object In .GroupMemberViewModelCollection.SelectedViewModelList.OrderBy(Function(x) x.Debtor_LastName)
+                For Each crDebtorVM As Object In .GroupMemberViewModelCollection.SelectedViewModelList.OrderBy(Function(x As Object) x.Debtor_LastName)
                     Await crDebtorVM.LoadDebtorAsync
                     crMailVM.MailRecipients.Add(
                         New paraModels.CommunicationInfo With {

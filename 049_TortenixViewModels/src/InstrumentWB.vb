@@ -887,7 +887,7 @@ Public Class InstrumentWB
               Dim rc = Await cp.UpdateContactAsync(cm, False)
               If Not rc.Success Then ErrorAction("Commit failed " + rc.ErrorContext.Message) : Return False
 
-              Dim im As New Tortenix.Xperios.Models.PupilModel
+              Dim im As New Models.PupilModel
               im.PupilID = u.PupilID
               im.Adult = u.Adult
               im.PupilNo = u.PupilNo
@@ -1003,7 +1003,7 @@ Public Class InstrumentWB
 
     If rm.ResourceStatus >= 3 Then
       Dim hrid As Guid = Guid.NewGuid
-      Dim rh As New Tortenix.Xperios.Models.HireModel
+      Dim rh As New Tortenix.Models.HireModel
       rh.HireID = hrid
       rh.ServiceType = Parent.HireServiceType
       rh.ApplicationDate = FromDate

@@ -29,6 +29,12 @@ Public Class LKGroupViewModel
 			Return Me.LKGroupModel.ID
 		End Get
 	End Property
+	Public ReadOnly Property GroupID As System.Guid
+		Get
+			If Bootstrapper.isDesignMode OrElse LKGroupModel Is Nothing Then Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
+			Return Me.LKGroupModel.GroupID
+		End Get
+	End Property
 	Public ReadOnly Property GroupID_Label As String
 		Get
 			Dim UserLabel As String = ""

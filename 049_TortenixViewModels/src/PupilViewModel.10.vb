@@ -2,7 +2,7 @@ Imports Tortenix.Core
 Imports Tortenix.Core.ViewModels
 
 Partial Public Class PupilViewModel
-    Inherits RecordCardBaseViewModel(Of Tortenix.Xperios.Models.PupilModel)
+    Inherits RecordCardBaseViewModel(Of Tortenix.Models.PupilModel)
     Implements IContactTypeViewModel
 
 #Region "Fields"

@@ -11,7 +11,7 @@ Imports Tortenix.DataServices
 Imports Zendevio.Models
 
 Partial Public Class PupilViewModel
-  Inherits RecordCardBaseViewModel(Of Tortenix.Xperios.Models.PupilModel)
+  Inherits RecordCardBaseViewModel(Of Tortenix.Models.PupilModel)
   Implements IContactTypeViewModel
 
 #Region " Properties - Non-Database "

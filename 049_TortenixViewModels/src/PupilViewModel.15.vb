@@ -5,7 +5,7 @@ Imports Tortenix.Core.ViewModels
 Imports Tortenix.DataProxy
 Imports Tortenix.Models
 Partial Public Class PupilViewModel
-    Inherits RecordCardBaseViewModel(Of Tortenix.Xperios.Models.PupilModel)
+    Inherits RecordCardBaseViewModel(Of Tortenix.Models.PupilModel)
     Implements IContactTypeViewModel
 
     Public Async Function UpdateLKData(PupilProxy As PupilProxy) As Task

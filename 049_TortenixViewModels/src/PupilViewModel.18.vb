@@ -7,7 +7,7 @@ Imports Tortenix.Models
 Imports Tortenix.Core.Utilities
 
 Partial Public Class PupilViewModel
-    Inherits Tortenix.Core.ViewModels.RecordCardBaseViewModel(Of Tortenix.Xperios.Models.PupilModel)
+    Inherits Tortenix.Core.ViewModels.RecordCardBaseViewModel(Of Tortenix.Models.PupilModel)
     Implements IContactTypeViewModel
 
     Private Enum TabIndexEnum As Integer
