@@ -169,6 +169,70 @@ Partial Public Class TortenixPupilTuition
 
     End Sub
 
+    ''' <summary>
+    ''' Merges this panel's tools into the host's tuition ribbon tab with the "Tuition_" prefix that
+    ''' RibbonToolClick and the display code test for.
+    ''' </summary>
+    Public Sub BuildRibbon(ByVal RibbonTab As Infragistics.Win.UltraWinToolbars.RibbonTab)
+        ContainerToolBarManager = RibbonTab.Ribbon.ToolbarsManager
+        CoreFunctions.MergeRibbon("Tuition_", RibbonTab, tbManager, 0)
+    End Sub
+
+    ''' <summary>
+    ''' Handles the tuition tools of the host's ribbon; returns False for any other key.
+    ''' </summary>
+    Public Function RibbonToolClick(ByVal e As Infragistics.Win.UltraWinToolbars.ToolClickEventArgs) As Boolean
+
+        Select Case e.Tool.Key
+
+            Case "Tuition_EnterFinishDate"
+                ' The finish date is entered for the active lesson plan line, else for the
+                ' first line of the active tuition.
+                Dim tblPupilProvision As DataObject.Models.tblPupilProvision = Nothing
+                If dgLessonPlanDetail.ActiveRow IsNot Nothing AndAlso TypeOf dgLessonPlanDetail.ActiveRow.ListObject Is DataObject.Models.tblPupilProvision Then
+                    tblPupilProvision = DirectCast(dgLessonPlanDetail.ActiveRow.ListObject, DataObject.Models.tblPupilProvision)
+                ElseIf dgTuition.ActiveRow IsNot Nothing AndAlso TypeOf dgTuition.ActiveRow.ListObject Is DataObject.Models.tblPupilTuition Then
+                    tblPupilProvision = DirectCast(dgTuition.ActiveRow.ListObject, DataObject.Models.tblPupilTuition).tblPupilTuitionDetails.SelectMany(Function(O) O.tblPupilProvisions).FirstOrDefault
+                End If
+                If tblPupilProvision IsNot Nothing Then
+                    EnterFinishDate(tblPupilProvision)
+                End If
+                Return True
+
+            Case "Tuition_ShowAll"
+                m_ShowAll = Not m_ShowAll
+                ContainerToolBarManager.Tools("Tuition_ShowAll").SharedProps.Caption = If(m_ShowAll, "Show Current Tuition", "Show All Tuition")
+                LoadPupilTuitionGrid()
+                Return True
+
+            Case "Tuition_ShowTuitionDetail"
+                m_ShowPupilTuitionDetail = Not m_ShowPupilTuitionDetail
+                refreshTuitionDisplayMode()
+                Return True
+
+            Case "Tuition_ShowBilling"
+                m_ShowPupilBIlling = Not m_ShowPupilBIlling
+                refreshTuitionDisplayMode()
+                Return True
+
+            Case "Tuition_ToggleAttendance"
+                Dim colAttendance = dgLessonPlanDetail.DisplayLayout.Bands(0).Columns("Attendance")
+                colAttendance.Hidden = Not colAttendance.Hidden
+                ContainerToolBarManager.Tools("Tuition_ToggleAttendance").SharedProps.Caption = If(colAttendance.Hidden, "Show Attendance", "Hide Attendance")
+                Return True
+
+            Case "Tuition_AddModule"
+                m_frmPupilCourse = New frmPupilCourse
+                m_frmPupilCourse.Display(frmPupilCourse.sourceType.PupilCourse, m_tblDiaryVenueList, m_tblPupil)
+                Return True
+
+            Case Else
+                Return False
+
+        End Select
+
+    End Function
+
     Public Sub LoadPupilTuitionGrid()
 
 

@@ -49,7 +49,7 @@ Partial Public Class TortenixPupilTuition
                 tblActivityPlan = ds.GetActivityPlan(tblPupilProvision.ActivityPlan)
             End Using
 
-            Dim tblProvision As DataObject.Models.tblProvision = tblActivityPlan.tblProvisions.Where(Function(c) c.ProvisionID = tblPupilProvision.ProvisionID).FirstOrDefault
+            Dim tblProvision As DataObject.Models.tblProvision = tblActivityPlan.tblProvisions.Where(Function(c) c.Provision = tblPupilProvision.Provision).FirstOrDefault
 
             If tblProvision Is Nothing Then
                 'Abnormal Situation - Try to get the latest provision

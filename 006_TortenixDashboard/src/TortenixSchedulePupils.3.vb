@@ -57,8 +57,9 @@ Partial Public Class TortenixSchedulePupils
         Dim cty = CType(dgTuition.ActiveRow.ListObject, tblPupilProvision)
         Dim tuition = cty.tblPupilTuitionDetail.tblPupilTuition
         ' Only the billing period with the latest FromDate for this provision decides the debt
-        ' highlight.
-        Dim billing = (From tblPupilBillingPeriods In tuition.tblPupilBillingPeriods Where tblPupilBillingPeriods.ProvisionID = cty.tblPupilTuitionDetail.ProvisionID Order By tblPupilBillingPeriods.FromDate Descending Select tblPupilBillingPeriods).FirstOrDefault
+        ' highlight. Billing periods carry no provision, so those starting within the pupil
+        ' provision's dates are this provision's.
+        Dim billing = (From tblPupilBillingPeriods In tuition.tblPupilBillingPeriods Where tblPupilBillingPeriods.FromDate >= cty.FromDate AndAlso tblPupilBillingPeriods.FromDate <= cty.ToDate Order By tblPupilBillingPeriods.FromDate Descending Select tblPupilBillingPeriods).FirstOrDefault
         If billing IsNot Nothing Then
             If billing.DebtorBalance > 0 AndAlso m_tblParameterEducation.HighlightPupilsWithDebtOnSchedule Then
                 ' ActiveRowAppearance belongs to the layout-wide Override, so its colour

@@ -471,7 +471,7 @@ Partial Public Class frmTeacher
 
             If tabControl.SelectedTab.Key = "Events" Then
                 If Not EventsDisplayed Then
-                    TortenixEvents1.DisplayForTeacher(m_FunctionKey, m_tblTeacher.TeacherID, AddressOf ModifiedCallback, AddressOf ShowPopupMenu)
+                    TortenixEvents1.DisplayForTeacher(m_FunctionKey, m_tblTeacher.TeacherID, New dModifiedCallBack(AddressOf ModifiedCallback), New dShowPopupMenu(AddressOf ShowPopupMenu))
                 End If
             End If
 

@@ -36,7 +36,7 @@ Imports Tortenix.CoreV4
     Private WithEvents _frmBase_Fill_Panel_Toolbars_Dock_Area_Bottom As Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea
     Friend WithEvents bsTeacherQualification As System.Windows.Forms.BindingSource
     Friend WithEvents UltraTabPageControl2 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
-    Friend WithEvents TortenixContactListMembership1 As Tortenix.CoreV4.TortenixContactListMembership
+    Friend WithEvents TortenixContactListMembership1 As Tortenix.Dashboard.TortenixContactListMembership
     Friend WithEvents TabTimesheets As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
     Friend WithEvents TabTimesheets_Fill_Panel As System.Windows.Forms.Panel
     Private WithEvents _TabTimesheets_Toolbars_Dock_Area_Left As Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea
@@ -45,21 +45,21 @@ Imports Tortenix.CoreV4
     Private WithEvents _TabTimesheets_Toolbars_Dock_Area_Right As Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea
     Private WithEvents _TabTimesheets_Toolbars_Dock_Area_Top As Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea
     Private WithEvents _TabTimesheets_Toolbars_Dock_Area_Bottom As Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea
-    Friend WithEvents TortenixUserPublishProfile1 As Tortenix.CoreV4.TortenixContactPublishProfile
+    Friend WithEvents TortenixUserPublishProfile1 As Tortenix.Dashboard.TortenixContactPublishProfile
     Friend WithEvents bsFTE As System.Windows.Forms.BindingSource
     Friend WithEvents txtLandLine2 As Infragistics.Win.UltraWinEditors.UltraTextEditor
     Friend WithEvents lblOtherTelNo As Infragistics.Win.Misc.UltraLabel
     Friend WithEvents tabTeacherPayments As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
     Friend WithEvents UltraTabPageControl8 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
     Friend WithEvents UltraTabPageControl9 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
-    Friend WithEvents TortenixEvents1 As Tortenix.CoreV4.TortenixEvents
+    Friend WithEvents TortenixEvents1 As Tortenix.Dashboard.TortenixEvents
     ''' <summary>
     ''' An UltraMaskedEdit holds typed input to the pattern of its input mask, so the value keeps
     ''' that shape as it is entered.
     ''' </summary>
     Friend WithEvents meSortCode As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
     Friend WithEvents UltraTabPageControl10 As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
-    Friend WithEvents TortenixResourceHireLoan1 As Tortenix.CoreV4.TortenixResourceHireLoan
+    Friend WithEvents TortenixResourceHireLoan1 As Tortenix.Dashboard.TortenixResourceHireLoan
     Friend WithEvents TortenixSchedule1 As Tortenix.Dashboard.TortenixSchedule
     Friend WithEvents htmlBio As Tortenix.CoreV4.TortenixHTML
 
