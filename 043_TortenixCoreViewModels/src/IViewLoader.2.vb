@@ -11,4 +11,9 @@ Partial Public Interface IViewLoader
     Function SaveFileDialog(Filter As String, StartDirectory As String, Optional Filename As String = "") As String
 
     Sub SearchForm(UserControl As Object, SearchFormText As String)
+
+    ''' <summary>
+    ''' Opens the mail editor for V5's MailViewModel (049), passed as Object since 043 can't name it.
+    ''' </summary>
+    Sub SendMail(MailViewModel As Object)
 End Interface

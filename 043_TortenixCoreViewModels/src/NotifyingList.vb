@@ -1,6 +1,8 @@
 Imports Tortenix.Xperios.Core
 
 Public Class NotifyingList(Of [T]) : Inherits List(Of [T])
+    Implements System.Collections.Specialized.INotifyCollectionChanged
+    Public Event CollectionChanged As System.Collections.Specialized.NotifyCollectionChangedEventHandler Implements System.Collections.Specialized.INotifyCollectionChanged.CollectionChanged
     Public Event ItemAdded(item As [T])
     Public Event ItemRemoved(item As [T])
     Public Event ListCleared()
@@ -20,6 +22,7 @@ Public Class NotifyingList(Of [T]) : Inherits List(Of [T])
     Public Overloads Sub Add(item As [T])
         MyBase.Add(item)
         RaiseEvent ItemAdded(item)
+        RaiseEvent CollectionChanged(Me, New System.Collections.Specialized.NotifyCollectionChangedEventArgs(System.Collections.Specialized.NotifyCollectionChangedAction.Add, item))
     End Sub
 
     Public Overloads Function Remove(item As [T]) As Boolean
@@ -28,6 +31,7 @@ Public Class NotifyingList(Of [T]) : Inherits List(Of [T])
         ' A failed removal, such as an item not in the list, raises nothing.
         If RemoveOk Then
             RaiseEvent ItemRemoved(item)
+            RaiseEvent CollectionChanged(Me, New System.Collections.Specialized.NotifyCollectionChangedEventArgs(System.Collections.Specialized.NotifyCollectionChangedAction.Remove, item))
         End If
 
         Return RemoveOk
@@ -37,5 +41,6 @@ Public Class NotifyingList(Of [T]) : Inherits List(Of [T])
         MyBase.Clear()
 
         RaiseEvent ListCleared()
+        RaiseEvent CollectionChanged(Me, New System.Collections.Specialized.NotifyCollectionChangedEventArgs(System.Collections.Specialized.NotifyCollectionChangedAction.Reset))
     End Sub
 End Class

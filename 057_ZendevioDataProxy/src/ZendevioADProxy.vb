@@ -137,6 +137,13 @@ Public Class ZendevioADProxy
         Dim Result As ServerModelReplyContext(Of ZendevioContactModel) = OpenResult
         Return Result
     End Function 'CreateUserAsync
+    ''' <summary>Create a user, handing the service the web portal address the new user signs in at</summary>
+    ''' <param name="ZendevioContactModel">User Zendevio data</param>
+    ''' <param name="WebPortalAddress">Web portal address of the customer</param>
+    Public Async Function CreateUserAsync(ByVal ZendevioContactModel As ZendevioContactModel, ByVal WebPortalAddress As String) As Task(Of ServerModelReplyContext(Of ZendevioContactModel))
+        Dim ParmList As String = $"WebPortalAddress={WebPortalAddress}"
+        Return Await PostAndGetModelAsync(Of ZendevioContactModel, ZendevioContactModel)("ZendevioAD/CreateUser", ParmList, ZendevioContactModel).ConfigureAwait(False)
+    End Function 'CreateUserAsync
     Public Async Function UpdateUserSignInAsync(ByVal ZendevioID As Guid, ByVal EmailSignIn As String) As Task(Of ServerReplyContext) _
      Implements IZendevioADProxy.UpdateUserSignInAsync
         Dim ParmList As String = $"ZendevioID={ZendevioID.ToString}&EmailSignIn={EmailSignIn}"

@@ -88,6 +88,32 @@ Partial Public Class ZendevioContactModel
     ''' </summary>
     <DataMember>
     Public Property Identities As List(Of ZendevioIdentity)
+    ''' <summary>
+    ''' The sign-in names a new account is created with (Type "emailAddress", Value the address).
+    ''' </summary>
+    <DataMember>
+    Public Property SignInNamesList As List(Of SignInNames)
+
+    ''' <summary>
+    ''' The address of the "emailAddress" identity, else Email. Setting it writes that identity,
+    ''' adding it (and the list) when missing.
+    ''' </summary>
+    Public Property EmailSignIn As String
+        Get
+            Dim Identity = Identities?.Where(Function(x) x.SignInType = "emailAddress").FirstOrDefault
+            If Identity IsNot Nothing Then Return Identity.IssuerAssignedId
+            Return Email
+        End Get
+        Set(value As String)
+            If Identities Is Nothing Then Identities = New List(Of ZendevioIdentity)
+            Dim Identity = Identities.Where(Function(x) x.SignInType = "emailAddress").FirstOrDefault
+            If Identity Is Nothing Then
+                Identity = New ZendevioIdentity With {.SignInType = "emailAddress"}
+                Identities.Add(Identity)
+            End If
+            Identity.IssuerAssignedId = value
+        End Set
+    End Property
     <DataMember>
     Public Property ForcePasswordReset As Boolean = False
     <DataMember>

@@ -36,6 +36,12 @@ Public Class ZendevioEnums
         ' the directory only, to find whether an account holds it.
         All = IncludeADandSQLDataandThumbnail
         EmailSignIn = ADData
+        ' V4/V5 spellings: core and ProfileForAdminFunction read the directory profile (names,
+        ' address, phones, sign-in) that the callers show or match on; Minimal only finds the
+        ' account that holds a sign-in, as EmailSignIn does.
+        core = IncludeADData
+        ProfileForAdminFunction = IncludeADData
+        Minimal = ADData
     End Enum
 
     Public Enum GlobalSearchModelItemTypeEnum
