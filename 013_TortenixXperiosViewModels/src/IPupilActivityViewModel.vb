@@ -182,6 +182,7 @@ Public Interface IPupilActivityViewModel
     ReadOnly Property Tuition_Header As String
 
     Property Status As String
+    Property StartDate As Date?
     Property FinishDate As System.Nullable(Of Date)
     Property PupilID As System.Nullable(Of System.Guid)
     Property Debtor As System.Nullable(Of Guid)
@@ -210,5 +211,6 @@ Public Interface IPupilActivityViewModel
 
     ReadOnly Property LKServiceTypeViewModel As LKServiceTypeViewModel
     ReadOnly Property ServiceTypeCategory As ServiceTypeModel.ServiceTypeCategoryEnum
+    Function CalculateValuesAsync(AcademicYearTerm As Guid?) As Task(Of ServerObjectReplyContext(Of CalculationOutput))
 
 End Interface

@@ -389,16 +389,21 @@ Partial Public MustInherit Class PupilActivityViewModel
         End Get
     End Property
 
-    Public ReadOnly Property DepositAmt As Decimal
+    Public Overridable Property DepositAmt As Decimal
         Get
             If CalculationOutput IsNot Nothing Then
                 Return CalculationOutput.DepositAmtApplied
             End If
             Return 0
         End Get
+        Set(value As Decimal)
+            If CalculationOutput IsNot Nothing Then
+                CalculationOutput.DepositAmtApplied = value
+            End If
+        End Set
     End Property
 
-    Public ReadOnly Property DepositAmt_Label As String
+    Public Overridable ReadOnly Property DepositAmt_Label As String
         Get
             Return XperiosLanguage.GetLanguageString("DepositAmt", "Deposit Amt")
         End Get
@@ -432,7 +437,7 @@ Partial Public MustInherit Class PupilActivityViewModel
         End Get
     End Property
 
-    Public ReadOnly Property DepositAmt_ToolTip As String
+    Public Overridable ReadOnly Property DepositAmt_ToolTip As String
         Get
             Return XperiosLanguage.GetLanguageString("DepositAmt_ToolTip", "Enter Deposit Amt")
         End Get
@@ -444,29 +449,34 @@ Partial Public MustInherit Class PupilActivityViewModel
         End Get
     End Property
 
-    Public ReadOnly Property Fee As Decimal
+    Public Overridable Property Fee As Decimal
         Get
             If CalculationOutput IsNot Nothing Then
                 Return CalculationOutput.FeeApplied
             End If
             Return 0
         End Get
+        Set(value As Decimal)
+            If CalculationOutput IsNot Nothing Then
+                CalculationOutput.FeeApplied = value
+            End If
+        End Set
     End Property
 
-    Public ReadOnly Property Fee_Label As String
+    Public Overridable ReadOnly Property Fee_Label As String
         Get
             Return XperiosLanguage.GetLanguageString("Fee", "Fee")
         End Get
 
     End Property
 
-    Public ReadOnly Property Fee_Visible As Boolean
+    Public Overridable ReadOnly Property Fee_Visible As Boolean
         Get
             Return True
         End Get
     End Property
 
-    Public ReadOnly Property Fee_ToolTip As String
+    Public Overridable ReadOnly Property Fee_ToolTip As String
         Get
             Return XperiosLanguage.GetLanguageString("Fee_ToolTip", "Enter Fee")
         End Get
@@ -478,13 +488,18 @@ Partial Public MustInherit Class PupilActivityViewModel
         End Get
     End Property
 
-    Public ReadOnly Property SubsidyAmt As Decimal
+    Public Overridable Property SubsidyAmt As Decimal
         Get
             If CalculationOutput IsNot Nothing Then
                 Return CalculationOutput.SubsidyAmtApplied
             End If
             Return 0
         End Get
+        Set(value As Decimal)
+            If CalculationOutput IsNot Nothing Then
+                CalculationOutput.SubsidyAmtApplied = value
+            End If
+        End Set
     End Property
 
     Public ReadOnly Property RemissionAmt_Formatted As String
@@ -493,22 +508,32 @@ Partial Public MustInherit Class PupilActivityViewModel
         End Get
     End Property
 
-    Public ReadOnly Property RemissionAmt As Decimal
+    Public Overridable Property RemissionAmt As Decimal
         Get
             If CalculationOutput IsNot Nothing Then
                 Return CalculationOutput.RemissionAmtApplied
             End If
             Return 0
         End Get
+        Set(value As Decimal)
+            If CalculationOutput IsNot Nothing Then
+                CalculationOutput.RemissionAmtApplied = value
+            End If
+        End Set
     End Property
 
-    Public ReadOnly Property DiscountCodeAmt As Decimal
+    Public Overridable Property DiscountCodeAmt As Decimal
         Get
             If CalculationOutput IsNot Nothing Then
                 Return CalculationOutput.DiscountCodeAmtApplied
             End If
             Return 0
         End Get
+        Set(value As Decimal)
+            If CalculationOutput IsNot Nothing Then
+                CalculationOutput.DiscountCodeAmtApplied = value
+            End If
+        End Set
     End Property
 
     Public ReadOnly Property SiblingDiscount_Formatted As String
@@ -517,22 +542,27 @@ Partial Public MustInherit Class PupilActivityViewModel
         End Get
     End Property
 
-    Public ReadOnly Property SiblingDiscount As Decimal
+    Public Overridable Property SiblingDiscount As Decimal
         Get
             If CalculationOutput IsNot Nothing Then
                 Return CalculationOutput.SiblingDiscountAmtApplied
             End If
             Return 0
         End Get
+        Set(value As Decimal)
+            If CalculationOutput IsNot Nothing Then
+                CalculationOutput.SiblingDiscountAmtApplied = value
+            End If
+        End Set
     End Property
 
-    Public ReadOnly Property SiblingDiscount_Label As String
+    Public Overridable ReadOnly Property SiblingDiscount_Label As String
         Get
             Return XperiosLanguage.GetLanguageString("SiblingDiscount", "Sibling Discount")
         End Get
     End Property
 
-    Public ReadOnly Property SiblingDiscount_Visible() As Boolean
+    Public Overridable ReadOnly Property SiblingDiscount_Visible() As Boolean
         Get
             ' Same visibility rule as DepositAmt_Visible, applied to the sibling discount amount.
             Select Case UserCodeCheckVisibility("SiblingDiscount")
@@ -556,7 +586,7 @@ Partial Public MustInherit Class PupilActivityViewModel
         End Get
     End Property
 
-    Public ReadOnly Property SiblingDiscount_ToolTip As String
+    Public Overridable ReadOnly Property SiblingDiscount_ToolTip As String
         Get
             Return XperiosLanguage.GetLanguageString("SiblingDiscount_ToolTip", "Enter Sibling Discount")
         End Get
@@ -568,22 +598,27 @@ Partial Public MustInherit Class PupilActivityViewModel
         End Get
     End Property
 
-    Public ReadOnly Property MultiDiscount As Decimal
+    Public Overridable Property MultiDiscount As Decimal
         Get
             If CalculationOutput IsNot Nothing Then
                 Return CalculationOutput.MultiActivityDiscountAmtApplied
             End If
             Return 0
         End Get
+        Set(value As Decimal)
+            If CalculationOutput IsNot Nothing Then
+                CalculationOutput.MultiActivityDiscountAmtApplied = value
+            End If
+        End Set
     End Property
 
-    Public ReadOnly Property MultiDiscount_Label As String
+    Public Overridable ReadOnly Property MultiDiscount_Label As String
         Get
             Return XperiosLanguage.GetLanguageString("MultiDiscount", "Multi Discount")
         End Get
     End Property
 
-    Public ReadOnly Property MultiDiscount_Visible() As Boolean
+    Public Overridable ReadOnly Property MultiDiscount_Visible() As Boolean
         Get
             ' Same visibility rule as DepositAmt_Visible, applied to the multi discount amount.
             Select Case UserCodeCheckVisibility("MultiDiscount")
@@ -607,7 +642,7 @@ Partial Public MustInherit Class PupilActivityViewModel
         End Get
     End Property
 
-    Public ReadOnly Property MultiDiscount_ToolTip As String
+    Public Overridable ReadOnly Property MultiDiscount_ToolTip As String
         Get
             Return XperiosLanguage.GetLanguageString("MultiDiscount_ToolTip", "Enter Multi Discount")
         End Get
@@ -664,16 +699,21 @@ Partial Public MustInherit Class PupilActivityViewModel
         End Get
     End Property
 
-    Public ReadOnly Property GoodsValue As Decimal
+    Public Overridable Property GoodsValue As Decimal
         Get
             If CalculationOutput IsNot Nothing Then
                 Return CalculationOutput.GoodsAmtApplied
             End If
             Return 0
         End Get
+        Set(value As Decimal)
+            If CalculationOutput IsNot Nothing Then
+                CalculationOutput.GoodsAmtApplied = value
+            End If
+        End Set
     End Property
 
-    Public ReadOnly Property GoodsValue_Label As String
+    Public Overridable ReadOnly Property GoodsValue_Label As String
         Get
             Return XperiosLanguage.GetLanguageString("GoodValue", "Goods Value")
         End Get
@@ -682,7 +722,7 @@ Partial Public MustInherit Class PupilActivityViewModel
     ''' <summary>
     ''' Goods value is shown only when the current configuration uses VAT.
     ''' </summary>
-    Public ReadOnly Property GoodsValue_Visible() As Boolean
+    Public Overridable ReadOnly Property GoodsValue_Visible() As Boolean
         Get
             Return XperiosViewModel.CurrentConfiguration.UseVAT
         End Get
@@ -694,13 +734,18 @@ Partial Public MustInherit Class PupilActivityViewModel
         End Get
     End Property
 
-    Public ReadOnly Property VATValue As Decimal
+    Public Overridable Property VATValue As Decimal
         Get
             If CalculationOutput IsNot Nothing Then
                 Return CalculationOutput.VATAmtApplied
             End If
             Return 0
         End Get
+        Set(value As Decimal)
+            If CalculationOutput IsNot Nothing Then
+                CalculationOutput.VATAmtApplied = value
+            End If
+        End Set
     End Property
 
     Public ReadOnly Property NettValue_Formatted As String

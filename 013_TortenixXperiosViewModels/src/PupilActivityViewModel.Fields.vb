@@ -53,7 +53,7 @@ Partial Public MustInherit Class PupilActivityViewModel
     Public Overridable ReadOnly Property SiblingDiscountValue_ToolTip As String
     Public Overridable ReadOnly Property SiblingDiscountValue_Visible As Boolean
 
-    Public Overridable Property StartDate As Date?
+    Public Overridable Property StartDate As Date? Implements IPupilActivityViewModel.StartDate
 
     Public Overridable ReadOnly Property SubsidyAmt_Label As String
     Public Overridable ReadOnly Property SubsidyAmt_ToolTip As String
@@ -75,7 +75,7 @@ Partial Public MustInherit Class PupilActivityViewModel
     ''' <summary>
     ''' Works out the activity's fees for the given academic year term (all terms when Nothing).
     ''' </summary>
-    Protected Friend MustOverride Function CalculateValuesAsync(AcademicYearTerm As Guid?) As Task(Of ServerObjectReplyContext(Of CalculationOutput))
+    Protected Friend MustOverride Function CalculateValuesAsync(AcademicYearTerm As Guid?) As Task(Of ServerObjectReplyContext(Of CalculationOutput)) Implements IPupilActivityViewModel.CalculateValuesAsync
 
 #End Region
 

@@ -918,6 +918,8 @@ Partial Public Class PupilActivityViewModelCollection : Inherits ListBaseViewMod
 
 #End Region
 
+    Public Property GetFilteredDataAction As Func(Of List(Of Object)) Implements IExcelViewModel.GetFilteredDataAction
+
 #Region "PupilActivityViewMode by the Activity ServiceType Category, (allows different filters and column & Form displays)"
 
 
