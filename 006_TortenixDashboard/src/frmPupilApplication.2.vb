@@ -55,8 +55,8 @@ Partial Public Class frmPupilApplication
 
         Tortenix.Dashboard.ComboLookup.LookupInvoiceSet(cbxInvoiceSet)
 
-        mParameterEducation = Tortenix.Manager.DataProxy.ParameterEducation.tblParameterEducation(ConnectionKey)
-        mParameterFinance = Tortenix.Manager.DataProxy.ParameterFinance.tblParameterFinance(ConnectionKey)
+        mParameterEducation = ParameterEducation.tblParameterEducation(ConnectionKey)
+        mParameterFinance = ParameterFinance.tblParameterFinance(ConnectionKey)
 
         ' The academic year starts on the 1st of StartAcademicYearMonth. If today's month is
         ' earlier than that month, the current academic year began last calendar year. For

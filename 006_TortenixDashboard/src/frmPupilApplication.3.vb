@@ -128,7 +128,7 @@ Partial Public Class frmPupilApplication
                 optPaymentType.Enabled = False
                 'Load the receipt
                 Using objPayslip As Payslip = New Payslip(Common.ConnectionKey)
-                    objSlipLine = objPayslip.GetPayslipLine(m_tblPupilApplication.ReceiptID, m_tblPupilApplication.ReceiptLineNo)
+                    objSlipLine = objPayslip.GetPayslip(m_tblPupilApplication.ReceiptID)?.tblPayslipLines.FirstOrDefault(Function(l) l.TransLineNo = m_tblPupilApplication.ReceiptLineNo)
                 End Using
                 If objSlipLine IsNot Nothing Then
                     ' Paid amount and cheque number are locked once a receipt line exists for

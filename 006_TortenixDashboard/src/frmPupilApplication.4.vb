@@ -41,7 +41,7 @@ Partial Public Class frmPupilApplication
                     Dim pupilPaymentLine As tblPayslipLine
                     '
                     Using oPupilPayment As New Payslip(Common.ConnectionKey)
-                        pupilPaymentLine = oPupilPayment.GetPayslipLine(m_tblPupilApplication.ReceiptID, m_tblPupilApplication.ReceiptLineNo)
+                        pupilPaymentLine = oPupilPayment.GetPayslip(m_tblPupilApplication.ReceiptID)?.tblPayslipLines.FirstOrDefault(Function(l) l.TransLineNo = m_tblPupilApplication.ReceiptLineNo)
                     End Using
 
                     ' If no receipt line is found, neither the banked rule nor the allocated rule
