@@ -56,7 +56,7 @@ Partial Public Class frmDatabaseUtility
         Select Case UltraOptionSet1.Value
             Case UtilityOption.ClearSLA
                 functionName = "Clear SLA Agreed Date"
-                Using school As New Schooling.School(Common.ConnectionKey)
+                Using school As New Tortenix.Dashboard.School(Common.ConnectionKey)
                     ' Invoke is synchronous, so the school object is still alive for the whole
                     ' call and is disposed only afterwards.
                     Invoke(New dClearSLAAgreed(AddressOf school.ClearSLAAgreed), UpdateContext)
@@ -234,13 +234,13 @@ Partial Public Class frmDatabaseUtility
     End Sub
 
     Private Sub TransferSchools(ByVal UpdateContext As UpdateContext, ByVal FromSchoolID As Guid, ByVal ToSchoolID As Guid)
-        Using school As New Schooling.School(Common.ConnectionKey)
+        Using school As New Tortenix.Dashboard.School(Common.ConnectionKey)
             TransferSchoolsResultMsg = school.TransferSchools(UpdateContext, FromSchoolID, ToSchoolID)
         End Using
     End Sub
 
     Private Sub UpdateScheduleAndTeacherDurationsBasedOnPupilDurations(ByVal UpdateContext As UpdateContext)
-        Using schedule As New Scheduling.Schedule(Common.ConnectionKey)
+        Using schedule As New Tortenix.Dashboard.Schedule(Common.ConnectionKey)
             m_ProcessReporter = New CoreV4.ProcessProgessReporter(AddressOf setStatusText, Nothing, Nothing, AddressOf ReportProcessResult)
             Dim count As Integer = 0
             ' Only the provision period from the selector picks the schedules; an empty list makes

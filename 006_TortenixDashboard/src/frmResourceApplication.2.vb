@@ -71,7 +71,7 @@ Partial Public Class frmResourceApplication
         End If
 
         ' The resource list is loaded by resource group.
-        Tortenix.CoreV4.ComboLookup.LookupResourceGroup(cbxResource)
+        ComboLookup.LookupResourceGroup(cbxResource)
 
         ' The academic year starts in the configured month. If that month has not yet come this
         ' calendar year, the year began last calendar year. For example, with start month 9 and

@@ -120,7 +120,7 @@ Partial Public Class frmResourceApplication
                     Using oPayslip As New Tortenix.Dashboard.Payslip(CoreV4.Common.ConnectionKey)
                         ' ReceiptID must be set whenever ReceiptNo is not 0, because .Value is
                         ' read without a check.
-                        swPayslipLine = oPayslip.GetPayslipLine(.ReceiptID.Value, .ReceiptLineNo)
+                        swPayslipLine = oPayslip.GetPayslip(.ReceiptID.Value)?.tblPayslipLines.FirstOrDefault(Function(l) l.TransLineNo = .ReceiptLineNo)
                     End Using
                     If swPayslipLine IsNot Nothing Then
                         ' Disable data that cannot be reversed

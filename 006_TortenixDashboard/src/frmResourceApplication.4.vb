@@ -65,7 +65,7 @@ Partial Public Class frmResourceApplication
         'hire --- create an invoice for data proc to pick up
         Dim LocalInvoice As New tblDLInvoice
         With LocalInvoice
-            Using DAL As New DataAccessLayer.DLInvoice(CoreV4.Common.ConnectionKey)
+            Using DAL As New Tortenix.Dashboard.DLInvoice(CoreV4.Common.ConnectionKey)
                 .TransNo = DAL.GetDLGetNextInvoiceNo(0)
             End Using
             'Invoice Date
@@ -83,7 +83,7 @@ Partial Public Class frmResourceApplication
             ' Convert.ToBoolean(0) is False.
             .RequiresFinanceSync = Convert.ToBoolean(0)
 
-            Using BTDAL As New DataAccessLayer.BillingType(CoreV4.Common.ConnectionKey)
+            Using BTDAL As New Tortenix.Dashboard.BillingType(CoreV4.Common.ConnectionKey)
                 .BillingPeriod = BTDAL.GetBillingPeriodFromDate(LocalHire.BillingType.Value, Now.Date).BillingPeriod
             End Using
             'BillingType / Date ==== term 1 / term 2 etc... 
@@ -115,7 +115,7 @@ Partial Public Class frmResourceApplication
         Dim LocalInvoiceLine As New tblDLInvoiceLine
         'Get the vat code for the default vat code
         Dim LocalVATCode As New tblVATCode
-        Using vatdal As New DataAccessLayer.VATCode(CoreV4.Common.ConnectionKey)
+        Using vatdal As New Tortenix.Dashboard.VATCode(CoreV4.Common.ConnectionKey)
             LocalVATCode = vatdal.GetVATCode(ParameterFinance.tblParameterFinance(CoreV4.Common.ConnectionKey).VATCode.Value)
 
         End Using
@@ -133,14 +133,14 @@ Partial Public Class frmResourceApplication
             .Narrative = "Resource application for pupil:" & txtPupilName.Text & "."
             .Funding = m_tblResourceApplication.Funding
             .Department = m_tblResourceApplication.Department
-            Using Ra As New DataAccessLayer.ResourceGroup(CoreV4.Common.ConnectionKey)
+            Using Ra As New Tortenix.Dashboard.ResourceGroup(CoreV4.Common.ConnectionKey)
                 .LedgerCodeID = Ra.GetResourceGroup(m_tblResourceApplication.ResourceGroup).LedgerCodeID
             End Using
 
             .PupilID = m_tblResourceApplication.PupilID
             .ActivityRate = m_tblResourceApplication.ActivityRate
         End With
-        Using ORDAL As New DataAccessLayer.Payslip(CoreV4.Common.ConnectionKey)
+        Using ORDAL As New Tortenix.Dashboard.Payslip(CoreV4.Common.ConnectionKey)
             ' A payslip is raised only for a non-zero paid total. An on-account entry produces the
             ' invoice without a receipt.
             If txtTotalPaid.Value <> 0 Then
@@ -190,7 +190,7 @@ Partial Public Class frmResourceApplication
                         ' The amount is the paid value negated, so a payment of 30.00 is allocated
                         ' as -30.00.
                         Allocation.Amount = LocalPayslip.TransValue * -1
-                        Using la As New DataAccessLayer.LedgerAllocation(CoreV4.Common.ConnectionKey)
+                        Using la As New Tortenix.Dashboard.LedgerAllocation(CoreV4.Common.ConnectionKey)
                             la.UpdateLedgerAllocation(UpdateContext, Allocation)
                         End Using
                     End If
@@ -205,20 +205,20 @@ Partial Public Class frmResourceApplication
             ' allocation, through the same UpdateContext.
             LocalInvoice.tblDLInvoiceLines.Add(LocalInvoiceLine)
 
-            Using DAL As New DataAccessLayer.DLInvoice(CoreV4.Common.ConnectionKey)
+            Using DAL As New Tortenix.Dashboard.DLInvoice(CoreV4.Common.ConnectionKey)
                 DAL.UpdateDLInvoice(UpdateContext, LocalInvoice)
             End Using
         End Using
 
         LocalResourceHire.tblResourceHireLoanBillingPeriods.Add(LocalHireBillingPeriod)
 
-        Using RHLDAL As New DataAccessLayer.ResourceHireLoan(CoreV4.Common.ConnectionKey)
+        Using RHLDAL As New Tortenix.Dashboard.ResourceHireLoan(CoreV4.Common.ConnectionKey)
 
             RHLDAL.UpdateResourceHireLoan(UpdateContext, LocalHire)
         End Using
 
         'done bye  how was your stay
-        Using DAL As New DataAccessLayer.ResourceApplication(CoreV4.Common.ConnectionKey)
+        Using DAL As New Tortenix.Dashboard.ResourceApplication(CoreV4.Common.ConnectionKey)
             DAL.UpdateResourceApplication(UpdateContext, m_tblResourceApplication)
         End Using
         Modified = False
@@ -306,7 +306,7 @@ Partial Public Class frmResourceApplication
             'if this is for pupil intendancy how do we do that cos i ain't that payer.
             If m_tblResourceApplication.CustomerContactID = Guid.Empty AndAlso m_tblResourceApplication.CustomerType = "S" Then
                 Dim LocalPupil As tblPupil
-                Using DAL As New DataAccessLayer.Pupil(CoreV4.Common.ConnectionKey)
+                Using DAL As New Tortenix.Dashboard.Pupil(CoreV4.Common.ConnectionKey)
                     LocalPupil = DAL.GetPupil(PupilLKItem.ID)
                 End Using
                 Dim SchoolID As Guid = Guid.Empty
@@ -425,14 +425,14 @@ Partial Public Class frmResourceApplication
         ' the resolved rate cost for the start date replaces it.
         m_HireCost = txtHireCost.Value
         If cbxHireRate.Value IsNot Nothing AndAlso cbxFunding.Value IsNot Nothing Then
-            Using ARDal As New DataAccessLayer.ActivityRate(CoreV4.Common.ConnectionKey)
+            Using ARDal As New Tortenix.Dashboard.ActivityRate(CoreV4.Common.ConnectionKey)
                 Dim LocalPFinance = ParameterFinance.tblParameterFinance(CoreV4.Common.ConnectionKey)
                 m_HireCost = ARDal.GetActivityRateResoledCost(cbxHireRate.Value, cbxFunding.Value, dtStartDate.Value, False, False, LocalPFinance.UseAlternateDDRate).ActivityRateResolvedCost
             End Using
         End If
         If chkHireSubsidy.Checked = True AndAlso Not cbxHireSubsidy.Value = Nothing Then
             Dim LocalSubsidy As tblSubsidy
-            Using SDAL As New DataAccessLayer.Subsidy(CoreV4.Common.ConnectionKey)
+            Using SDAL As New Tortenix.Dashboard.Subsidy(CoreV4.Common.ConnectionKey)
                 LocalSubsidy = SDAL.GetSubsidy(cbxHireSubsidy.Value)
             End Using
             If LocalSubsidy.SubsidyType = "P" Then
@@ -445,7 +445,7 @@ Partial Public Class frmResourceApplication
         End If
         If chkHireRemission.Checked = True AndAlso Not cbxHireRemission.Value = Nothing Then
             Dim LocalRemission As tblRemission
-            Using RDAL As New DataAccessLayer.Remission(CoreV4.Common.ConnectionKey)
+            Using RDAL As New Tortenix.Dashboard.Remission(CoreV4.Common.ConnectionKey)
                 LocalRemission = RDAL.GetRemission(cbxHireRemission.Value)
             End Using
             ' Only a percentage remission sets the amount here. Any other type leaves

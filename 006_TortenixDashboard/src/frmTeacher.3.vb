@@ -339,7 +339,7 @@ Partial Public Class frmTeacher
         Else
             Try
                 SyncLookupView(ID)
-                Using objTeacher As New Tortenix.DataObject.Models.dao.Teacher(Common.ConnectionKey)
+                Using objTeacher As New Tortenix.Dashboard.Teacher(Common.ConnectionKey)
                     tblTeacher = objTeacher.GetTeacher(ID)
                 End Using
                 ' m_tblTeacher keeps the result of GetTeacher as returned. It is Nothing when the
@@ -355,7 +355,7 @@ Partial Public Class frmTeacher
                 Else
                     ConvertFromContact = False
                 End If
-                Using objContact As New Tortenix.DataObject.Models.dao.Contact(Common.ConnectionKey)
+                Using objContact As New Tortenix.Dashboard.Contact(Common.ConnectionKey)
                     tblTeacher.tblContact = objContact.GetContact(ID)
                 End Using
                 Me.Exists = True

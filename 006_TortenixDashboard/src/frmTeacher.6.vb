@@ -61,7 +61,7 @@ Partial Public Class frmTeacher
                     ' The activity lookup is refilled each time the tab opens. If it returns
                     ' nothing, the tab is disabled and its tooltip explains why, so it cannot be
                     ' chosen again.
-                    LookupActivity(cbxActivity, "", "")
+                    ComboLookup.LookupActivity(cbxActivity, "", "")
                     If cbxActivity.Rows.Count = 0 Then
                         tabControl.Tabs.Item("TeacherActivityTab").Enabled = False
                         tabControl.Tabs.Item("TeacherActivityTab").ToolTipText = NO_ACTIVITIES_ERROR
@@ -76,8 +76,8 @@ Partial Public Class frmTeacher
                             Activities.Add(activity.ID)
                         Next
                     End If
-                    LookupAssessment(cbxFromAssessment, True)
-                    LookupAssessment(cbxToAssessment, True)
+                    ComboLookup.LookupAssessment(cbxFromAssessment, True)
+                    ComboLookup.LookupAssessment(cbxToAssessment, True)
 
                     ' The grid is bound only on the first visit, so later visits keep the rows and
                     ' edits already in the grid.
