@@ -40,7 +40,7 @@ Partial Public Class AuditionApplicantViewModelCollection
 
   End Function
 
-  Public Overrides Sub DropExecute(DropDetail As DropDetail)
+  Public Overrides Async Function DropExecuteAsync(DropDetail As DropDetail) As Task
 
     ' The exact runtime type is compared, so a subclass of LKStudyViewModel or LKGroupViewModel
     ' does not match either branch.
@@ -61,7 +61,7 @@ Partial Public Class AuditionApplicantViewModelCollection
                End Function)
     End If
 
-  End Sub
+  End Function
 
 #End Region
 

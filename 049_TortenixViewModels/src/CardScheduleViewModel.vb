@@ -2736,7 +2736,7 @@ Public ReadOnly Property Debtor_BlockAllCommunication As Boolean
 
 #Region "ProcessCommandAsync Override"
 
-    Public Overrides Async Function ProcessCommandAsync(Param As String) As Task(Of Tortenix.Xperios.Core.CommandReplyContext)
+    Public Overrides Async Function ProcessCommandAsync(Param As Object) As Task(Of Tortenix.Xperios.Core.CommandReplyContext)
         Dim Result As CommandReplyContext
         Dim Mgr As ContactActivityManager
         Select Case Param

@@ -53,7 +53,7 @@ Partial Public Class ContactActivityItemViewModel
 
     End Function
 
-    Public Overrides Async Function ProcessCommandAsync(Param As String) As Task(Of CommandReplyContext)
+    Public Overrides Async Function ProcessCommandAsync(Param As Object) As Task(Of CommandReplyContext)
         Dim SwitchType As String
         SwitchType = Param
 

@@ -5,7 +5,7 @@ Imports Tortenix.Core.ViewModels
 Imports Zendevio.ViewModels
 
 Partial Public Class DiscountCodeViewModel 
-    Inherits Tortenix.ViewModels.RecordCardBaseViewModel(Of DiscountCodeModel)
+    Inherits RecordCardBaseViewModel(Of DiscountCodeModel)
 
 
 #Region "Record Properties Overrides"

@@ -73,6 +73,9 @@ Partial Public Class EventDelegateViewModel
             End If
         End If
     End Function
+    Public Async Function LoadDebtorAsync() As Task
+        Await EnsureDebtor_DebtorLKLoaded()
+    End Function
     <DebuggerStepThrough()>
     Public Async Function EnsureBooker_ContactLKLoaded() As Task
         If (Me.m_Booker_ContactLK Is Nothing OrElse Me.m_Booker_ContactLK.ID <> Me.Booker) Then

@@ -89,7 +89,7 @@ Partial Public Class EventViewModel
 
             End If
 
-            For Each rl In Me.EventDelegateViewModelCollection.SelectedViewModelList
+            For Each rl As EventDelegateViewModel In Me.EventDelegateViewModelCollection.SelectedViewModelList
 
                 Await rl.LoadDebtorAsync
 

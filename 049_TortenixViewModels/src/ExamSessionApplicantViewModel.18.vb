@@ -81,6 +81,10 @@ Partial Public Class ExamSessionApplicantViewModel
         End If
     End Function
 
+    Public Async Function LoadDebtorAsync() As Task
+        Await EnsureDebtor_DebtorLKLoaded()
+    End Function
+
     Public Async Function EnsureBooker_ContactLKLoaded() As Task
         ' Same rule as the pupil lookup, keyed on Booker.
         If Me.m_Booker_ContactLK Is Nothing OrElse Me.m_Booker_ContactLK.ID <> Me.Booker Then

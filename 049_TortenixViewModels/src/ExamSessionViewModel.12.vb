@@ -126,7 +126,7 @@ Partial Public Class ExamSessionViewModel
 			End If
 
 			' Debtors are loaded before sorting, because the sort key is the debtor's last name.
-			For Each ApplicantViewModel In ExamSessionApplicantViewModelCollection.SelectedViewModelList
+			For Each ApplicantViewModel As ExamSessionApplicantViewModel In ExamSessionApplicantViewModelCollection.SelectedViewModelList
 				Await ApplicantViewModel.LoadDebtorAsync()
 				Await uow.IncrementProgressAsync(1)
 			Next

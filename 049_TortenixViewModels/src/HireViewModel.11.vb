@@ -27,17 +27,17 @@ Partial Public Class HireViewModel
       If ChangePropertyValue(Of Boolean)(m_EditHire, value) Then
         RaisePropertyChanged(NameOf(EditHire))
         RaisePropertyChanged(NameOf(Status_Visible))
-        RaisePropertyChanged(NameOf(Subject_Visible))
-        RaisePropertyChanged(NameOf(Part_Visible))
-        RaisePropertyChanged(NameOf(StartDate_Visible))
-        RaisePropertyChanged(NameOf(FinishDate_Visible))
-        RaisePropertyChanged(NameOf(LeaveReason_Visible))
-        RaisePropertyChanged(NameOf(ChargePeriod_Visible))
-        RaisePropertyChanged(NameOf(InitialDiscount_Visible))
-        RaisePropertyChanged(NameOf(Remission_Visible))
-        RaisePropertyChanged(NameOf(Bursary1_Visible))
-        RaisePropertyChanged(NameOf(Bursary2_Visible))
-        RaisePropertyChanged(NameOf(Notes_Visible))
+        RaisePropertyChanged("Subject_Visible")
+        RaisePropertyChanged("Part_Visible")
+        RaisePropertyChanged("StartDate_Visible")
+        RaisePropertyChanged("FinishDate_Visible")
+        RaisePropertyChanged("LeaveReason_Visible")
+        RaisePropertyChanged("ChargePeriod_Visible")
+        RaisePropertyChanged("InitialDiscount_Visible")
+        RaisePropertyChanged("Remission_Visible")
+        RaisePropertyChanged("Bursary1_Visible")
+        RaisePropertyChanged("Bursary2_Visible")
+        RaisePropertyChanged("Notes_Visible")
         ParentCollection.ParentRecordCardViewModel.RefreshToolBar()
       End If
     End Set
@@ -356,7 +356,7 @@ Partial Public Class HireViewModel
   Private Sub PupilViewModelPropertyChanged(sender As Object, e As PropertyChangedEventArgs)
     Select Case e.PropertyName
       Case Is = NameOf(ContactConsentViewModelCollection)
-        RaisePropertyChanged(NameOf(PupilConsentDetails_Visible))
+        RaisePropertyChanged("PupilConsentDetails_Visible")
       Case Else
     End Select
   End Sub

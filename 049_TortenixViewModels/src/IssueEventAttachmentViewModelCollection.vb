@@ -293,7 +293,7 @@ Public Class IssueEventAttachmentViewModelCollection
     ''' <summary>
     ''' Param is ignored, and the reply is always a success.
     ''' </summary>
-    Public Overrides Async Function ProcessCommandAsync(ByVal Param As String) As System.Threading.Tasks.Task(Of CommandReplyContext)
+    Public Overrides Async Function ProcessCommandAsync(ByVal Param As Object) As System.Threading.Tasks.Task(Of CommandReplyContext)
 
         Return Await System.Threading.Tasks.Task.FromResult(New CommandReplyContext(True))
 

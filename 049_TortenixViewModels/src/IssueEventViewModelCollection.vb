@@ -300,7 +300,7 @@ Public Class IssueEventViewModelCollection
     ''' <summary>
     ''' Unknown commands do nothing and still return success.
     ''' </summary>
-    Public Overrides Async Function ProcessCommandAsync(Param As String) As Task(Of Tortenix.Xperios.Core.CommandReplyContext)
+    Public Overrides Async Function ProcessCommandAsync(Param As Object) As Task(Of Tortenix.Xperios.Core.CommandReplyContext)
         Dim SubParam As String = Param
 
         Select Case SubParam

@@ -1412,7 +1412,7 @@ Public Class IssueViewModelCollection
   ''' Unknown commands are ignored and still reported as successful. Documentation opens the help
   ''' address through the shell on a pool thread and leaves the selected option unchanged.
   ''' </summary>
-  Public Overrides Async Function ProcessCommandAsync(ByVal Param As String) As Task(Of CommandReplyContext)
+  Public Overrides Async Function ProcessCommandAsync(ByVal Param As Object) As Task(Of CommandReplyContext)
     Dim Action As String
     Action = Param
 

@@ -190,8 +190,8 @@ Public Class LKDisabilityViewModel
     ''' failure is passed back; success returns a new, empty reply context rather than srcRV.
     ''' </summary>
     <DebuggerStepThrough> Public Async Function GetItem(ID As Guid) As Task(Of ServerReplyContext) Implements ILKDisabilityViewModel.GetItem
-        Dim dp As New DataProxy.DisabilityProxy
-        Dim srcRV As ServerLKModelReplyContext(Of LKDisabilityModel) = Await dp.DisabilityLookupItemAsync(ID, False)
+        Dim dp As New Tortenix.Xperios.DataProxy.DisabilityProxy
+        Dim srcRV As ServerLKModelReplyContext(Of LKDisabilityModel) = Await dp.DisabilityLookupItemAsync(ID)
         If srcRV.Success = False Then
             Return srcRV.ToServerReplyContext
         Else

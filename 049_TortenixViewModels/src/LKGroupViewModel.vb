@@ -899,6 +899,14 @@ Public Class LKGroupViewModel
 			Return Me.LKGroupModel.Archive
 		End Get
 	End Property
+	''' <summary>
+	''' A group can be picked for a new membership while it is not archived.
+	''' </summary>
+	Public ReadOnly Property IsAvailable As Boolean
+		Get
+			Return Not Archive
+		End Get
+	End Property
 	Public ReadOnly Property Archive_Label As String
 		Get
 			Dim UserLabel As String = ""

@@ -4,7 +4,7 @@ Imports System.Collections.ObjectModel
 Imports System.ComponentModel
 
 Public Class LKIssueEventAttachmentViewModelCollection
-  Inherits Tortenix.Core.ViewModels.LKBaseViewModelCollection
+  Inherits LKBaseViewModelCollection
 
   Private m_vmLK As ObservableCollection(Of LKIssueEventAttachmentViewModel)
   Public ReadOnly Property vmFilteredLK As IEnumerable(Of LKIssueEventAttachmentViewModel)

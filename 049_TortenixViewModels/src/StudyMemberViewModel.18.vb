@@ -76,7 +76,7 @@ Partial Public Class StudyMemberViewModel
         Me.ParentCollection.ParentViewModel.RefreshToolBar()
     End Sub
 
-    Public Overrides Async Function ProcessCommandAsync(Param As String) As Task(Of CommandReplyContext)
+    Public Overrides Async Function ProcessCommandAsync(Param As Object) As Task(Of CommandReplyContext)
         Select Case Param
             Case "EditStudy"
                 If Await Me.ParentCollection.StudyMemberEditAsync(Me.Study_StudyDsc) Then

@@ -3,7 +3,7 @@ Imports Tortenix.Core.ViewModels
 Partial Public Class StudyMemberViewModelCollection
     Inherits PupilActivityViewModelCollection
 
-    Public Overrides Async Sub DropExecute(ByVal DropDetail As DropDetail)
+    Public Overrides Async Function DropExecuteAsync(ByVal DropDetail As DropDetail) As Task
 
         Select Case DropDetail.DestinationName
             Case "dgAvailableStudies"
@@ -16,7 +16,7 @@ Partial Public Class StudyMemberViewModelCollection
                             ' non-active member cancels the whole progress.
                             If vm.Status <> "A" Then
                                 DisplayErrorMessage("Transfer Study Member", "You can only Progress Active Study Members")
-                                Exit Sub
+                                Exit Function
 
                             End If
                         Next
@@ -28,13 +28,13 @@ Partial Public Class StudyMemberViewModelCollection
                                 Dim Reply As ServerReplyContext = Await vm.GetItem(0)
                                 If Not Reply.Success Then
                                     DisplayErrorMessage("Get Study Member", Reply.ErrorContext, Nothing)
-                                    Exit Sub
+                                    Exit Function
                                 End If
                             End If
                             Dim ItemReply As ServerReplyContext = Await vm.LoadStudyMemberItemsAsync(False)
                             If Not ItemReply.Success Then
                                 DisplayErrorMessage("Get Study Member Items", ItemReply.ErrorContext, Nothing)
-                                Exit Sub
+                                Exit Function
                             End If
                             vm.Status = "P"
                             ' DirectCast throws if the drop target's data context is not an
@@ -51,7 +51,7 @@ Partial Public Class StudyMemberViewModelCollection
                             ' non-evaluating member cancels the whole transfer.
                             If vm.Status <> "E" Then
                                 DisplayErrorMessage("Transfer Study Member", "You can only transfer Study Members who have an Evaluating status")
-                                Exit Sub
+                                Exit Function
 
                             End If
                         Next
@@ -63,13 +63,13 @@ Partial Public Class StudyMemberViewModelCollection
                                 Dim Reply As ServerReplyContext = Await vm.GetItem(0)
                                 If Not Reply.Success Then
                                     DisplayErrorMessage("Get Study Member", Reply.ErrorContext, Nothing)
-                                    Exit Sub
+                                    Exit Function
                                 End If
                             End If
                             Dim ItemReply As ServerReplyContext = Await vm.LoadStudyMemberItemsAsync(False)
                             If Not ItemReply.Success Then
                                 DisplayErrorMessage("Get Study Member Items", ItemReply.ErrorContext, Nothing)
-                                Exit Sub
+                                Exit Function
 
                             End If
                             vm.StudyMemberItemViewModelCollection.DeleteAll()
@@ -84,7 +84,7 @@ Partial Public Class StudyMemberViewModelCollection
         End Select
 
 
-    End Sub
+    End Function
 
 
 End Class

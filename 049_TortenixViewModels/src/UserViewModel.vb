@@ -919,7 +919,7 @@ Public Class UserViewModel
               If LKUserViewModelCollection IsNot Nothing Then
                 LKUserViewModelCollection.RefreshLookupList()
 
-                Dim UserRightProxy As New DataProxy.UserRightProxy
+                Dim UserRightProxy As New Tortenix.Xperios.DataProxy.UserRightProxy
 
                 For Each UserRightViewModel As UserRightViewModel In UserRightViewModelCollection.vmFilteredList
                   If UserRightViewModel.ItemModel IsNot Nothing Then

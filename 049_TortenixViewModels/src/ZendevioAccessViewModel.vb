@@ -558,7 +558,7 @@ Public Class ZendevioAccessViewModel
     ''' Every known command returns True, even when its step showed an error message. False
     ''' comes only from an exception, which is shown here, or from an unknown Param.
     ''' </summary>
-    Public Overrides Async Function ProcessCommandAsync(Param As String) As Task(Of CommandReplyContext)
+    Public Overrides Async Function ProcessCommandAsync(Param As Object) As Task(Of CommandReplyContext)
 
         Try
 
