@@ -261,13 +261,13 @@ Public Class Contact
         Return New List(Of dtoAddress)(Client.FindAddressByPostCode(Me.ConnectionKey, PostCode))
     End Function
 
-    Function ContactGetManualMerge() As Core.ServerObjectListReplyContext(Of dtoContactMergeSet)
+    Function ContactGetManualMerge() As Tortenix.Xperios.Core.ServerObjectListReplyContext(Of dtoContactMergeSet)
         Dim ReplyContext = Client.ContactGetManualMerge(Me.ConnectionKey)
 
         Return ReplyContext
     End Function
 
-    Function ContactDoManualMerge(ByVal PrimaryContactID As Guid, ByVal MatchedContactID As Guid) As Core.ServerReplyContext
+    Function ContactDoManualMerge(ByVal PrimaryContactID As Guid, ByVal MatchedContactID As Guid) As Tortenix.Xperios.Core.ServerReplyContext
         Return Client.ContactDoManualMerge(Me.ConnectionKey, PrimaryContactID, MatchedContactID)
     End Function
 

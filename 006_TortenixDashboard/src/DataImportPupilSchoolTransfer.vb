@@ -103,9 +103,9 @@ Public Class DataImportPupilSchoolTransfer
                     If useUPID = True Then
                         ' The lookup column follows useUPID, matching the fields added for the
                         ' same mode.
-                        CurrentPupil = dataPupil.GetPupilByUPID(m_ConnectionKey, drImport("PupilUPID"))
+                        CurrentPupil = dataPupil.GetPupilByUPID(drImport("PupilUPID"))
                     Else
-                        CurrentPupil = dataPupil.GetPupilByPupilNo(m_ConnectionKey, drImport("PupilNumber"))
+                        CurrentPupil = dataPupil.GetPupilByPupilNo(drImport("PupilNumber"))
                     End If
                     If Not CurrentPupil Is Nothing Then
 

@@ -83,13 +83,13 @@ Public Class DataProxyFunctions
     End Sub
 
     ''' <summary>
-    ''' Keeps every row whose RowState is anything but HasNoChanges. The same row objects are
+    ''' Keeps every row whose RowState is anything but Unchanged. The same row objects are
     ''' returned, not copies. An empty list gives an empty list.
     ''' </summary>
     Public Shared Function GetListChanges(Of T As Manager.DataObject.DataObjectRowBase)(ByVal OrgList As List(Of T)) As List(Of T)
         Dim NewList As New List(Of T)
         For Each Obj As Manager.DataObject.DataObjectRowBase In OrgList
-            If Obj.RowState <> Manager.DataObject.DataObjectRowBase.eRowState.HasNoChanges Then
+            If Obj.RowState <> Manager.DataObject.DataObjectRowBase.enumRowState.Unchanged Then
                 NewList.Add(Obj)
             End If
         Next
@@ -99,7 +99,7 @@ Public Class DataProxyFunctions
     Public Shared Sub AcceptChangesToList(Of T As Manager.DataObject.DataObjectRowBase)(ByRef OrgList As List(Of T))
         ' Only changed rows are touched. The list's contents and order stay the same.
         For Each Obj As Manager.DataObject.DataObjectRowBase In OrgList
-            If Obj.RowState <> Manager.DataObject.DataObjectRowBase.eRowState.HasNoChanges Then
+            If Obj.RowState <> Manager.DataObject.DataObjectRowBase.enumRowState.Unchanged Then
                 Obj.AcceptChanges()
             End If
         Next

@@ -17,7 +17,7 @@ Partial Public Class PluginDefinition
     ''' GetSearchInfoLines (Governor, Creditor, Resource, Pupil, Parent, CRMAccount, CRMContact,
     ''' both payer kinds and School) use Searchinfo. Every other key ignores it.
     ''' </summary>
-    Public Function GetLines(FunctionKey As String, dgList As UltraGrid, cboRecordList As Infragistics.Win.UltraWinGrid.UltraCombo, MenuDockingManager As UltraToolbarsManager, Searchinfo As DashboardSearch) As Boolean
+    Public Function GetLines(FunctionKey As String, dgList As UltraGrid, cboRecordList As Infragistics.Win.UltraWinGrid.UltraCombo, MenuDockingManager As UltraToolbarsManager, Searchinfo As DashboardSearch) As Boolean Implements IPluginDefinitionInterface.GetLines
         Select Case FunctionKey
             Case "Users"
                 ' This case passes an extra True to the lookup that the other simple cases do not.

@@ -26,7 +26,7 @@ Partial Public Class PluginDefinition
     ''' Each setting goes straight onto dgList as its line runs, so a failure part-way through
     ''' leaves the earlier settings applied.
     ''' </summary>
-    Public Function DisplayLines(ByVal FunctionKey As String, ByVal SubFunctionKey As String, dgList As Infragistics.Win.UltraWinGrid.UltraGrid) As Boolean
+    Public Function DisplayLines(ByVal FunctionKey As String, ByVal SubFunctionKey As String, dgList As Infragistics.Win.UltraWinGrid.UltraGrid) As Boolean Implements CoreV4.IPluginDefinitionInterface.DisplayLines
         Try
             ' This is set before the key is checked. An unrecognised key still returns False,
             ' but it leaves multi-column header sorting switched on.

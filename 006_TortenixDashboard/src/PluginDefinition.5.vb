@@ -19,7 +19,7 @@ Partial Public Class PluginDefinition
     ''' search definition is still built and returned, so a caller can ask for the columns alone.
     ''' Unknown keys return Nothing, and callers must check for that before using the result.
     ''' </summary>
-    Public Function DashboardSearchInfo(ByVal FunctionKey As String, ByVal MenuDockingManager As UltraWinToolbars.UltraToolbarsManager, ByVal dgList As UltraWinGrid.UltraGrid) As DashboardSearch
+    Public Function DashboardSearchInfo(ByVal FunctionKey As String, ByVal MenuDockingManager As UltraWinToolbars.UltraToolbarsManager, ByVal dgList As UltraWinGrid.UltraGrid) As DashboardSearch Implements IPluginDefinitionInterface.DashboardSearchInfo
 
         ' Under Visual Basic's default binary comparison the match is case-sensitive, so
         ' "resource" falls through to Case Else. A FunctionKey of Nothing compares as an empty

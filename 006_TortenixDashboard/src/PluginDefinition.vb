@@ -111,7 +111,7 @@ Partial Public Class PluginDefinition
         Return curInfo
     End Function
 
-    Public Function GetTipOfTheDay() As IO.Stream
+    Public Function GetTipOfTheDay() As IO.Stream Implements IPluginDefinitionInterface.GetTipOfTheDay
         Try
             ' The resource name uses the namespace of the runtime type, e.g.
             ' "Tortenix.Dashboard.TipOfTheDay.xml" for this class. A missing resource gives

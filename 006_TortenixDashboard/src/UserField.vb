@@ -142,7 +142,7 @@ Public Class UserField
 
                 Next
 
-                LookupTable = New Manager.DataObject.DataObjectLookupBase(Of DataObject.dtoUserTabLookup)(Now, Tabs)
+                LookupTable = New Manager.DataObject.DataObjectLookupBase(Of DataObject.dtoUserTabLookup)(Tabs)
 
                 'Save Cache
                 DOLookup.SaveLookupCache(LookupTable)

@@ -69,7 +69,7 @@ Public Class frmCRMAccount
     ''' Shows the card modally for a record supplied by the caller. It returns that record's
     ''' ContactID after the dialog closes. Exists is False, so a save raises ContactCreated.
     ''' </summary>
-    Public Function Populate(ByVal DisplayType As formDisplayType, tblContact As tblContact) As Guid
+    Public Overloads Function Populate(ByVal DisplayType As formDisplayType, tblContact As tblContact) As Guid
 
         CurDisplayType = DisplayType
         m_tblContact = tblContact

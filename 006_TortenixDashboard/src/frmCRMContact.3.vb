@@ -73,7 +73,7 @@ Partial Public Class frmCRMContact
     End Sub
 
 
-    Public Function Populate(ByVal DisplayType As formDisplayType, tblContact As Tortenix.DataObject.Models.tblContact) As Guid
+    Public Overloads Function Populate(ByVal DisplayType As formDisplayType, tblContact As Tortenix.DataObject.Models.tblContact) As Guid
         CurDisplayType = DisplayType
         m_tblContact = tblContact
 

@@ -45,7 +45,7 @@ Public Class frmCalculateSchoolBilling
         lbWarnings.Items.Add(Warning)
 
     End Sub
-    Protected Overrides Sub BeforeReportProduced(ByVal Rep As Tortenix.CoreV4.Report)
+    Protected Overrides Sub BeforeReportProduced(ByVal Rep As Tortenix.Dashboard.Report)
     End Sub
     Protected Overrides Sub DefineReports()
         Reports.Clear()
@@ -54,7 +54,7 @@ Public Class frmCalculateSchoolBilling
         lbWarnings.Visible = False
         lbWarnings.Items.Clear()
 
-        Dim r As New Tortenix.CoreV4.Report(Reflection.Assembly.GetExecutingAssembly, "SchoolBilling")
+        Dim r As New Tortenix.Dashboard.Report(Reflection.Assembly.GetExecutingAssembly, "SchoolBilling")
         r.RunTimeLocalFields.Add("__ReportTitle", System.String.Format("School Billing Report : {0} {1} {2}", Me.TortenixBillingType1.BillingTypeDsc, Me.TortenixBillingType1.PeriodYear, Me.TortenixBillingType1.BillingPeriodDsc))
 
         r.ReportSQLCommand.CommandText = "rptx_SchoolBilling"

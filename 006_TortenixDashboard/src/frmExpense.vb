@@ -34,7 +34,7 @@ Public Class frmExpense
 
     End Sub
 
-    Public Overrides Function Populate(DisplayType As formDisplayType, ID As Guid) As Guid
+    Public Overrides Function Populate(DisplayType As CoreV4.formDisplayType, ID As Guid) As Guid
         Me.txtExpenseDsc.Focus()
 
         CurDisplayType = DisplayType

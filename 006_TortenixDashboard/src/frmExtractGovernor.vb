@@ -247,7 +247,7 @@ Public Class frmExtractGovernor
 
     End Function
 
-    Public Overloads Sub Display()
+    Public Overloads Sub Display() Implements IExtract.Display
 
 
         Me.TortenixDateRange1.rdoSpecificDate.Checked = True
@@ -268,11 +268,11 @@ Public Class frmExtractGovernor
 
     End Sub
 
-    Public Overloads Sub Display(DynamicMenuItem As CoreV4.DynamicMenuItem, MenuCaption As String)
+    Public Overloads Sub Display(DynamicMenuItem As CoreV4.DynamicMenuItem, MenuCaption As String) Implements IExtract.Display
         Me.Display(DynamicMenuItem, MenuCaption, "")
     End Sub
 
-    Public Overloads Sub Display(DynamicMenuItem As CoreV4.DynamicMenuItem, MenuCaption As String, Options As String)
+    Public Overloads Sub Display(DynamicMenuItem As CoreV4.DynamicMenuItem, MenuCaption As String, Options As String) Implements IExtract.Display
         ' With no menu item, the default extract-query option stays selected and DoExtract takes
         ' its default paths.
         If Not DynamicMenuItem Is Nothing Then

@@ -218,7 +218,7 @@ Public Class frmExtractOpportunities
         End If
 
     End Sub
-    Private Sub Export_Progress(Msg As String, Value As Integer, MaxValue As Integer) Implements IExtract.Progress
+    Private Sub Export_Progress(Msg As String, Value As Integer, MaxValue As Integer)
 
         ' Maximum is set before Value so the new Value is measured against the new range. For
         ' example, 150 of 200 is not held against an old maximum of 100.
@@ -274,14 +274,14 @@ Public Class frmExtractOpportunities
 #Region "IMyForm"
 
 
-    Public Shadows Sub Display()
+    Public Shadows Sub Display() Implements IExtract.Display
 
         MyBase.Show()
     End Sub
-    Public Shadows Sub Display(DynamicMenuItem As CoreV4.DynamicMenuItem, MenuCaption As String)
+    Public Shadows Sub Display(DynamicMenuItem As CoreV4.DynamicMenuItem, MenuCaption As String) Implements IExtract.Display
         Display(DynamicMenuItem, MenuCaption, "")
     End Sub
-    Public Shadows Sub Display(DynamicMenuItem As CoreV4.DynamicMenuItem, MenuCaption As String, Options As String)
+    Public Shadows Sub Display(DynamicMenuItem As CoreV4.DynamicMenuItem, MenuCaption As String, Options As String) Implements IExtract.Display
 
         ' With no menu item, the Insight radio checked in the designer stays selected and
         ' MenuCaption stays unset. DoExtract then takes its no-menu paths.

@@ -247,7 +247,7 @@ Partial Public Class frmExtractPupilPayer
     End Sub
 
 
-    Public Overloads Sub Display(ByVal DynamicMenuItem As CoreV4.DynamicMenuItem, ByVal MenuCaption As String, ByVal Options As String)
+    Public Overloads Sub Display(ByVal DynamicMenuItem As CoreV4.DynamicMenuItem, ByVal MenuCaption As String, ByVal Options As String) Implements IExtract.Display
         If Not DynamicMenuItem Is Nothing Then
             ' Me. is needed because the parameters have the same names as the members and would
             ' otherwise hide them.

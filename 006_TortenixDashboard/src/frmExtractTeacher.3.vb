@@ -9,7 +9,7 @@ Partial Public Class frmExtractTeacher
     Inherits frmBase
     Implements IExtract
 
-    Private Sub Export_Progress(Msg As String, Value As Int32, MaxValue As Int32) Implements IExtract.Export_Progress
+    Private Sub Export_Progress(Msg As String, Value As Int32, MaxValue As Int32)
         ' Maximum is set before Value so that the new Value is applied against the new maximum.
         If StatusBar.Panels.Item("Progress").ProgressBarInfo.Maximum <> MaxValue Then
             StatusBar.Panels.Item("Progress").ProgressBarInfo.Maximum = MaxValue

@@ -29,7 +29,7 @@ Public Class frmFaculty
 
     End Sub
 
-    Public Overrides Function Populate(DisplayType As formDisplayType, ID As Guid) As Guid
+    Public Overrides Function Populate(DisplayType As CoreV4.formDisplayType, ID As Guid) As Guid
         CurDisplayType = DisplayType
 
         'Initialising a new faculty

@@ -60,9 +60,9 @@ Public Class frmPrintJournalRegister
         ' Only the invoice-set mode has its own layout; both layouts are fed by the same stored
         ' procedure.
         If Me.rdoInvSet.Checked = False Then
-            rptFormat = New Core.Report(System.Reflection.Assembly.GetExecutingAssembly, "JournalRegister")
+            rptFormat = New Tortenix.Dashboard.Report(System.Reflection.Assembly.GetExecutingAssembly, "JournalRegister")
         Else
-            rptFormat = New Core.Report(System.Reflection.Assembly.GetExecutingAssembly, "JournalRegisterByInvoiceSets")
+            rptFormat = New Tortenix.Dashboard.Report(System.Reflection.Assembly.GetExecutingAssembly, "JournalRegisterByInvoiceSets")
         End If
         ' @ByDate selects the filter mode: 1 is date range, 2 is invoice set, 3 is journal
         ' numbers. If no radio button is checked, the parameter is left out.

@@ -29,7 +29,7 @@ Public Class frmPrintPayClaimReport
     End Sub
 
     Protected Overrides Sub DefineReports()
-        Dim rpt As Reports.Report
+        Dim rpt As Tortenix.Dashboard.Report
         If cbxPayClaimDate.Value Is Nothing Then
             ShowErrorMessage("Please select a date", "Print Pay Claim Report")
         Else

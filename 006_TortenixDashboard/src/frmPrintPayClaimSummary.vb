@@ -54,7 +54,7 @@ Public Class frmPrintPayClaimSummary
 
 
     Protected Overrides Sub DefineReports()
-        Dim rpt As Reports.Report
+        Dim rpt As Tortenix.Dashboard.Report
         ' A teacher is required only while the box is ticked.
         If Me.chkTeacher.Checked AndAlso Me.cbxTeacher.Value Is Nothing Then
 

@@ -110,7 +110,7 @@ Public Class frmPrintServiceAdvice
         'First, clear out any Report instances
         Me.Reports.Clear()
 
-        Dim r As New Tortenix.Report(System.Reflection.Assembly.GetExecutingAssembly, "SchoolAdvice")
+        Dim r As New Tortenix.Dashboard.Report(System.Reflection.Assembly.GetExecutingAssembly, "SchoolAdvice")
 
         r.ReportSQLCommand.Parameters.AddWithValue("@BillingType", cbxBillingType.Value)
         r.ReportSQLCommand.Parameters.AddWithValue("@FromDate", New Date(cbxAcademicYear.Value, Tortenix.DataObject.ParameterEducation.tblParameterEducation(Common.ConnectionKey).StartAcademicYearMonth, 1))

@@ -120,14 +120,14 @@ Public Class frmPrintTeacherSchedules
 
         ' Exactly one report is queued per run.
         Reports.Clear()
-        Dim rep As Insight.Report
+        Dim rep As Tortenix.Dashboard.Report
         Dim sDateRange As String = TortenixDateRange1.getDateRangeString
         ' Option values come from the designer, "D" or "S"; any value other than "S" gives the
         ' detail layout.
         If optReportType.Value = "S" Then
-            rep = New Insight.Report(Reflection.Assembly.GetExecutingAssembly, "TeacherScheduleSummary")
+            rep = New Tortenix.Dashboard.Report(Reflection.Assembly.GetExecutingAssembly, "TeacherScheduleSummary")
         Else
-            rep = New Insight.Report(Reflection.Assembly.GetExecutingAssembly, "TeacherSchedule")
+            rep = New Tortenix.Dashboard.Report(Reflection.Assembly.GetExecutingAssembly, "TeacherSchedule")
         End If
 
 

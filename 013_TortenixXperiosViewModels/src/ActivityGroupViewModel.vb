@@ -664,19 +664,19 @@ Partial Public Class ActivityGroupViewModel
 
             ' A user-supplied format wins. A category value not listed below formats as "".
             Select Case Me.TeacherActivityType_TeacherActivityCategory
-                Case LKTeacherActivityTypeModel.TeacherActivityCategoryEnum.TuitionActivity
+                Case TeacherActivityTypeModel.TeacherActivityCategoryEnum.TuitionActivity
                     Return "Tuition Activity"
-                Case LKTeacherActivityTypeModel.TeacherActivityCategoryEnum.GroupMemberActivity
+                Case TeacherActivityTypeModel.TeacherActivityCategoryEnum.GroupActivity
                     Return "Group Member Activity"
-                Case LKTeacherActivityTypeModel.TeacherActivityCategoryEnum.AuditionActivity
+                Case TeacherActivityTypeModel.TeacherActivityCategoryEnum.AuditionActivity
                     Return "Audition Activity"
-                Case LKTeacherActivityTypeModel.TeacherActivityCategoryEnum.ExamActivity
+                Case TeacherActivityTypeModel.TeacherActivityCategoryEnum.ExamActivity
                     Return "Exam Activity"
-                Case LKTeacherActivityTypeModel.TeacherActivityCategoryEnum.PurchasedActivity
+                Case TeacherActivityTypeModel.TeacherActivityCategoryEnum.PurchasedActivity
                     Return "Purchased Activity"
-                Case LKTeacherActivityTypeModel.TeacherActivityCategoryEnum.AllowanceActivity
+                Case TeacherActivityTypeModel.TeacherActivityCategoryEnum.AllowanceActivity
                     Return "Allowance Activity"
-                Case LKTeacherActivityTypeModel.TeacherActivityCategoryEnum.EventActivity
+                Case TeacherActivityTypeModel.TeacherActivityCategoryEnum.EventActivity
                     Return "Event Activity"
             End Select
 

@@ -131,15 +131,15 @@ Partial Public Class ActivityPlanViewModel
                 ' excluded. A category matching none of the tests returns Nothing rather than an
                 ' empty list, so callers must handle Nothing.
                 If ServiceTypeModel.IsAllowanceServiceType(ServiceType_ServiceTypeCategory) Then
-                    Return LKList.Where(Function(x) Not CType(x, ILKActivityViewModel).Archive AndAlso CType(x, ILKActivityViewModel).TeacherActivityCategory = XperiosEnums.TeacherActivityCategoryEnum.Allowance).ToList
+                    Return LKList.Where(Function(x) Not CType(x, ILKActivityViewModel).Archive AndAlso CType(x, ILKActivityViewModel).TeacherActivityCategory = TeacherActivityTypeModel.TeacherActivityCategoryEnum.AllowanceActivity).ToList
                 ElseIf ServiceTypeModel.IsTuitionServiceType(ServiceType_ServiceTypeCategory) Then
-                    Return LKList.Where(Function(x) Not CType(x, ILKActivityViewModel).Archive AndAlso CType(x, ILKActivityViewModel).TeacherActivityCategory = XperiosEnums.TeacherActivityCategoryEnum.TuitionFees).ToList
+                    Return LKList.Where(Function(x) Not CType(x, ILKActivityViewModel).Archive AndAlso CType(x, ILKActivityViewModel).TeacherActivityCategory = TeacherActivityTypeModel.TeacherActivityCategoryEnum.TuitionActivity).ToList
                 ElseIf ServiceTypeModel.IsScheduledPurchaseServiceType(ServiceType_ServiceTypeCategory) Then
-                    Return LKList.Where(Function(x) Not CType(x, ILKActivityViewModel).Archive AndAlso CType(x, ILKActivityViewModel).TeacherActivityCategory = XperiosEnums.TeacherActivityCategoryEnum.ActivityDefinition).ToList
+                    Return LKList.Where(Function(x) Not CType(x, ILKActivityViewModel).Archive AndAlso CType(x, ILKActivityViewModel).TeacherActivityCategory = TeacherActivityTypeModel.TeacherActivityCategoryEnum.PurchasedActivity).ToList
                 ElseIf ServiceTypeModel.IsGroupServiceType(ServiceType_ServiceTypeCategory) Then
-                    Return LKList.Where(Function(x) Not CType(x, ILKActivityViewModel).Archive AndAlso CType(x, ILKActivityViewModel).TeacherActivityCategory = XperiosEnums.TeacherActivityCategoryEnum.Groups).ToList
+                    Return LKList.Where(Function(x) Not CType(x, ILKActivityViewModel).Archive AndAlso CType(x, ILKActivityViewModel).TeacherActivityCategory = TeacherActivityTypeModel.TeacherActivityCategoryEnum.GroupActivity).ToList
                 ElseIf ServiceTypeModel.IsEventServiceType(ServiceType_ServiceTypeCategory) Then
-                    Return LKList.Where(Function(x) Not CType(x, ILKActivityViewModel).Archive AndAlso CType(x, ILKActivityViewModel).TeacherActivityCategory = XperiosEnums.TeacherActivityCategoryEnum.Events).ToList
+                    Return LKList.Where(Function(x) Not CType(x, ILKActivityViewModel).Archive AndAlso CType(x, ILKActivityViewModel).TeacherActivityCategory = TeacherActivityTypeModel.TeacherActivityCategoryEnum.EventActivity).ToList
                 Else
                     Return Nothing
                 End If

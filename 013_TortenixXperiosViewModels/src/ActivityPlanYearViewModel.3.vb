@@ -93,7 +93,7 @@ Partial Public Class ActivityPlanYearViewModel
                 ' With no user rule, View mode hides a zero cost. Every other view mode shows
                 ' the field, so a zero value stays editable.
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Strings.Tortenix.Enums.PageViewMode.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.ViewMode Then
                         If Me.Term2Cost = 0 Then
                             Return False
                         Else
@@ -198,7 +198,7 @@ Partial Public Class ActivityPlanYearViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Strings.Tortenix.Enums.PageViewMode.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.ViewMode Then
                         ' In View mode a zero invoiced amount is hidden; every other mode
                         ' shows it.
                         If Me.Term2Invoiced = 0 Then
@@ -283,7 +283,7 @@ Partial Public Class ActivityPlanYearViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Strings.Tortenix.Enums.PageViewMode.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.ViewMode Then
                         ' In View mode a session count of zero hides the field.
                         If Me.Term2Sessions = 0 Then
                             Return False
@@ -426,7 +426,7 @@ Partial Public Class ActivityPlanYearViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Strings.Tortenix.Enums.PageViewMode.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.ViewMode Then
                         ' In View mode a missing date counts as empty and is hidden, in the
                         ' same way a zero hides the amount and session fields.
                         If Me.Term2StartDate.HasValue = False Then
@@ -522,7 +522,7 @@ Partial Public Class ActivityPlanYearViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Strings.Tortenix.Enums.PageViewMode.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.ViewMode Then
                         ' Zero hides the field only in View mode.
                         If Me.Term3Cost = 0 Then
                             Return False
@@ -615,7 +615,7 @@ Partial Public Class ActivityPlanYearViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Strings.Tortenix.Enums.PageViewMode.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.ViewMode Then
                         If Me.Term3Invoiced = 0 Then
                             Return False
                         Else
@@ -695,7 +695,7 @@ Partial Public Class ActivityPlanYearViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Strings.Tortenix.Enums.PageViewMode.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.ViewMode Then
                         ' In View mode zero sessions hides the field.
                         If Me.Term3Sessions = 0 Then
                             Return False
@@ -816,7 +816,7 @@ Partial Public Class ActivityPlanYearViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Strings.Tortenix.Enums.PageViewMode.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.ViewMode Then
                         ' A missing date is hidden in View mode.
                         If Me.Term3StartDate.HasValue = False Then
                             Return False
@@ -912,7 +912,7 @@ Partial Public Class ActivityPlanYearViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Strings.Tortenix.Enums.PageViewMode.View Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.ViewMode Then
                         ' A zero Term 4 cost is hidden in View mode only.
                         If Me.Term4Cost = 0 Then
                             Return False

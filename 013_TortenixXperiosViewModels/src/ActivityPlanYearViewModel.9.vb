@@ -8,25 +8,25 @@ Partial Public Class ActivityPlanYearViewModel
     Public Overrides Function UserCodeCheckVisibility(PropertyName As String) As TortenixCoreEnums.CheckVisibilityEnum
         Select Case PropertyName
             Case "ActivityRate"
-                If Me.ActivityPlanViewModel.ServiceType_ServiceTypeCategory = Models.XperiosEnums.ServiceTypeCategoryEnum.StandardRate OrElse Me.ActivityPlanViewModel.ServiceType_ServiceTypeCategory = Models.XperiosEnums.ServiceTypeCategoryEnum.Residential Then
+                If Me.ActivityPlanViewModel.ServiceType_ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.StandardRate OrElse Me.ActivityPlanViewModel.ServiceType_ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Residential Then
                     Return TortenixCoreEnums.CheckVisibilityEnum.Show
                 Else
                     Return TortenixCoreEnums.CheckVisibilityEnum.Hide
                 End If
             Case "OrderNo"
-                If Me.ActivityPlanViewModel.ServiceType_ServiceTypeCategory = Models.XperiosEnums.ServiceTypeCategoryEnum.StandardRate OrElse Me.ActivityPlanViewModel.ServiceType_ServiceTypeCategory = Models.XperiosEnums.ServiceTypeCategoryEnum.Residential Then
+                If Me.ActivityPlanViewModel.ServiceType_ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.StandardRate OrElse Me.ActivityPlanViewModel.ServiceType_ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Residential Then
                     Return TortenixCoreEnums.CheckVisibilityEnum.Show
                 Else
                     Return TortenixCoreEnums.CheckVisibilityEnum.Hide
                 End If
             Case "DiscountType"
-                If Me.ActivityPlanViewModel.ServiceType_ServiceTypeCategory = Models.XperiosEnums.ServiceTypeCategoryEnum.StandardRate OrElse Me.ActivityPlanViewModel.ServiceType_ServiceTypeCategory = Models.XperiosEnums.ServiceTypeCategoryEnum.Residential Then
+                If Me.ActivityPlanViewModel.ServiceType_ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.StandardRate OrElse Me.ActivityPlanViewModel.ServiceType_ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Residential Then
                     Return TortenixCoreEnums.CheckVisibilityEnum.Show
                 Else
                     Return TortenixCoreEnums.CheckVisibilityEnum.Hide
                 End If
             Case "Discount"
-                If Me.ActivityPlanViewModel.ServiceType_ServiceTypeCategory = Models.XperiosEnums.ServiceTypeCategoryEnum.StandardRate OrElse Me.ActivityPlanViewModel.ServiceType_ServiceTypeCategory = Models.XperiosEnums.ServiceTypeCategoryEnum.Residential Then
+                If Me.ActivityPlanViewModel.ServiceType_ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.StandardRate OrElse Me.ActivityPlanViewModel.ServiceType_ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Residential Then
                     ' For StandardRate or Residential plans, Discount is still hidden when
                     ' DiscountType is "N". That is why a DiscountType change re-raises
                     ' Discount_Visible.
@@ -38,7 +38,7 @@ Partial Public Class ActivityPlanYearViewModel
             ' Unlike the rate, order and discount fields, these two show only for StandardRate
             ' and not for Residential.
             Case "NoOfPupils", "SchoolYear" 'SC-3081
-                If Me.ActivityPlanViewModel.ServiceType_ServiceTypeCategory = Models.XperiosEnums.ServiceTypeCategoryEnum.StandardRate Then
+                If Me.ActivityPlanViewModel.ServiceType_ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.StandardRate Then
                     Return TortenixCoreEnums.CheckVisibilityEnum.Show
                 Else
                     Return TortenixCoreEnums.CheckVisibilityEnum.Hide
@@ -180,8 +180,8 @@ Partial Public Class ActivityPlanYearViewModel
     Public Overrides Function FilterLookup(Of T As ILKBaseViewModel)(LKName As String, LKList As List(Of T)) As List(Of T)
         Select Case LKName
             Case "ActivityRate"
-                If Me.ActivityPlanViewModel IsNot Nothing AndAlso (Me.ActivityPlanViewModel.ServiceType_ServiceTypeCategory = Models.XperiosEnums.ServiceTypeCategoryEnum.StandardRate OrElse Me.ActivityPlanViewModel.ServiceType_ServiceTypeCategory = Models.XperiosEnums.ServiceTypeCategoryEnum.Residential) Then
-                    Return LKList.Where(Function(itm) (DirectCast(itm, LK.ILKActivityRateViewModel)).ActivityRate IsNot Nothing AndAlso (DirectCast(itm, LK.ILKActivityRateViewModel)).ActivityRate.ServiceType IsNot Nothing AndAlso (DirectCast(itm, LK.ILKActivityRateViewModel)).ActivityRate.ServiceType.ServiceTypeCategory = Models.XperiosEnums.ServiceTypeCategoryEnum.StandardRate).ToList
+                If Me.ActivityPlanViewModel IsNot Nothing AndAlso (Me.ActivityPlanViewModel.ServiceType_ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.StandardRate OrElse Me.ActivityPlanViewModel.ServiceType_ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Residential) Then
+                    Return LKList.Where(Function(itm) (DirectCast(itm, LK.ILKActivityRateViewModel)).ActivityRate IsNot Nothing AndAlso (DirectCast(itm, LK.ILKActivityRateViewModel)).ActivityRate.ServiceType IsNot Nothing AndAlso (DirectCast(itm, LK.ILKActivityRateViewModel)).ActivityRate.ServiceType.ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.StandardRate).ToList
                 Else
                     Return Nothing
                 End If

@@ -466,19 +466,19 @@ Public Class AdvertViewModel
                 ' always built in the order User, Teacher, Debtor or Booker, School. For example,
                 ' a mask with the School and User flags set gives "User And School". A mask of 0
                 ' leaves RV as "".
-                If (ContactCategory And Models.AdvertModel.ContactCategoryEnum.User) <> Models.AdvertModel.ContactCategoryEnum.None Then
+                If (ContactCategory And Models.AdvertModel.ContactCategoryEnum.User) <> 0 Then
                     If RV <> "" Then RV = RV & " And "
                     RV = RV & "User"
                 End If
-                If (ContactCategory And Models.AdvertModel.ContactCategoryEnum.Teacher) <> Models.AdvertModel.ContactCategoryEnum.None Then
+                If (ContactCategory And Models.AdvertModel.ContactCategoryEnum.Teacher) <> 0 Then
                     If RV <> "" Then RV = RV & " And "
                     RV = RV & "Teacher"
                 End If
-                If (ContactCategory And Models.AdvertModel.ContactCategoryEnum.DebtorBooker) <> Models.AdvertModel.ContactCategoryEnum.None Then
+                If (ContactCategory And Models.AdvertModel.ContactCategoryEnum.DebtorBooker) <> 0 Then
                     If RV <> "" Then RV = RV & " And "
                     RV = RV & "Debtor or Booker"
                 End If
-                If (ContactCategory And Models.AdvertModel.ContactCategoryEnum.School) <> Models.AdvertModel.ContactCategoryEnum.None Then
+                If (ContactCategory And Models.AdvertModel.ContactCategoryEnum.School) <> 0 Then
                     If RV <> "" Then RV = RV & " And "
                     RV = RV & "School"
                 End If
@@ -1042,8 +1042,8 @@ Public Class AdvertViewModel
                         ' The on-screen lookup list is only touched when the console's current
                         ' collection holds adverts. Otherwise VMCollection stays Nothing and only
                         ' the sync copy is updated.
-                        If TypeOf ConsoleViewModel.DisplayContainerViewModel.LKViewModelCollection Is LKAdvertViewModelCollection Then
-                            VMCollection = ConsoleViewModel.DisplayContainerViewModel.LKViewModelCollection
+                        If TypeOf XperiosViewModel.ConsoleViewModel.DisplayContainerViewModel.LKViewModelCollection Is LKAdvertViewModelCollection Then
+                            VMCollection = XperiosViewModel.ConsoleViewModel.DisplayContainerViewModel.LKViewModelCollection
                         End If
                         ' Runs before AcceptAllChanges. UpdateLKDataAsync chooses between add,
                         ' update and delete from the WasAddedOrModified, WasAdded and WasDeleted
@@ -1102,7 +1102,7 @@ Public Class AdvertViewModel
                         Else
                             If Not LKAdvertViewModelCollection Is Nothing Then
                                 If Not LKAdvertViewModelCollection.VMLK Is Nothing Then
-                                    Dim vm As LKAdvertViewModel = LKAdvertViewModelCollection.VMLK.Where(Function(x) x.AdvertID = Me.AdvertID).FirstOrDefault
+                                    Dim vm As LKAdvertViewModel = LKAdvertViewModelCollection.VMLK.Where(Function(x) x.ID = Me.AdvertID).FirstOrDefault
                                     If Not vm Is Nothing Then
                                         vm.LKAdvertModel = lkm
                                     End If
@@ -1115,7 +1115,7 @@ Public Class AdvertViewModel
         ElseIf Me.ItemModel.WasDeleted Then
             Dim vm As LKAdvertViewModel = Nothing
             If Not LKAdvertViewModelCollection Is Nothing Then
-                vm = LKAdvertViewModelCollection.VMLK.Where(Function(x) x.AdvertID = Me.AdvertID).FirstOrDefault
+                vm = LKAdvertViewModelCollection.VMLK.Where(Function(x) x.ID = Me.AdvertID).FirstOrDefault
                 Dim lkm As Models.LKAdvertModel = vm.LKAdvertModel
                 LKAdvertViewModelCollection.VMLK.Remove(vm)
                 ' VMFilteredLK is checked after the removal. When nothing is left, the current

@@ -176,7 +176,7 @@ Public Class ApplicationAuditionItemViewModelCollection
   ''' non-dependency collection.
   ''' </summary>
   Public Async Function GetItemsBySubjectAsync(Subject As System.Guid) As Task(Of ServerModelListReplyContext(Of ApplicationAuditionItemModel))
-    Dim ModelReply = Await New Proxy.ApplicationAuditionItemProxy(Me.UseMaster).GetApplicationAuditionItemBySubjectAsync(Subject)
+    Dim ModelReply = Await New DataProxy.ApplicationAuditionItemProxy(Me.UseMaster).GetApplicationAuditionItemBySubjectAsync(Subject)
     Await Me.LoadListAsync(ModelReply)
     If Not Me.IsDependancyViewModel Then
       Me.LookupsLoaded = Await Me.LoadLookupsAsync()
@@ -233,7 +233,7 @@ Public Class ApplicationAuditionItemViewModelCollection
   Public Overloads Async Function UpdateListAsync(Optional ObjectStateAction As ObjectStateActionEnum = ObjectStateActionEnum.All) As Task(Of ServerReplyContext)
     Dim ModelList As List(Of ApplicationAuditionItemModel)
     Dim ServerReply As ServerReplyContext = New ServerReplyContext
-    Dim ItemProxy As New Proxy.ApplicationAuditionItemProxy(Me.UseMaster)
+    Dim ItemProxy As New DataProxy.ApplicationAuditionItemProxy(Me.UseMaster)
     ModelList = (From ApplicationAuditionItemViewModel As ApplicationAuditionItemViewModel In Me.VmList
                  Where ApplicationAuditionItemViewModel.ItemModelBase IsNot Nothing AndAlso ApplicationAuditionItemViewModel.ItemModelBase.IsUpdateRequired(ObjectStateAction)
                  Select ApplicationAuditionItemViewModel.ItemModel()).ToList
@@ -288,7 +288,7 @@ Public Class ApplicationAuditionItemViewModelCollection
   End Function
 
   Public Async Function GetItemAsync(ByVal ID As Guid) As Task(Of ServerReplyContext)
-    Dim ItemReply = Await New Proxy.ApplicationAuditionItemProxy(Me.UseMaster).GetApplicationAuditionItemAsync(ID)
+    Dim ItemReply = Await New DataProxy.ApplicationAuditionItemProxy(Me.UseMaster).GetApplicationAuditionItemAsync(ID)
     ' A failed reply or a missing model leaves the current list untouched.
     If ItemReply.Success AndAlso ItemReply.Model IsNot Nothing Then
       Me.VmList.Clear()
@@ -308,7 +308,7 @@ Public Class ApplicationAuditionItemViewModelCollection
   ''' </summary>
   Public Async Function GetListAsync(ByVal Offset As Integer, Take As Integer) As Task(Of ServerReplyContext)
     Dim ModelReply As ServerModelListReplyContext(Of ApplicationAuditionItemModel)
-    Using Proxy As New Proxy.ApplicationAuditionItemProxy(Me.UseMaster)
+    Using Proxy As New DataProxy.ApplicationAuditionItemProxy(Me.UseMaster)
       ModelReply = Await Proxy.GetApplicationAuditionItemListAsync(XperiosViewModel.IncludeArchive, Offset, Take)
       Await Me.LoadListAsync(ModelReply, Offset = 0)
 
@@ -409,7 +409,7 @@ Public Class ApplicationAuditionItemViewModelCollection
   ''' Same load pattern as GetItemsBySubjectAsync, filtered by application line.
   ''' </summary>
   Public Async Function GetItemsByApplicationLineAsync(ApplicationLine As System.Guid) As Task(Of ServerModelListReplyContext(Of ApplicationAuditionItemModel))
-    Dim ModelReply = Await New Proxy.ApplicationAuditionItemProxy(Me.UseMaster).GetApplicationAuditionItemByApplicationLineAsync(ApplicationLine)
+    Dim ModelReply = Await New DataProxy.ApplicationAuditionItemProxy(Me.UseMaster).GetApplicationAuditionItemByApplicationLineAsync(ApplicationLine)
     Await Me.LoadListAsync(ModelReply)
     If Not Me.IsDependancyViewModel Then
       Me.LookupsLoaded = Await Me.LoadLookupsAsync()
@@ -417,7 +417,7 @@ Public Class ApplicationAuditionItemViewModelCollection
     Return ModelReply
   End Function
   Public Async Function GetItemsByExamBoardAsync(ExamBoard As System.Guid) As Task(Of ServerModelListReplyContext(Of ApplicationAuditionItemModel))
-    Dim ModelReply = Await New Proxy.ApplicationAuditionItemProxy(Me.UseMaster).GetApplicationAuditionItemByExamBoardAsync(ExamBoard)
+    Dim ModelReply = Await New DataProxy.ApplicationAuditionItemProxy(Me.UseMaster).GetApplicationAuditionItemByExamBoardAsync(ExamBoard)
     Await Me.LoadListAsync(ModelReply)
     If Not Me.IsDependancyViewModel Then
       Me.LookupsLoaded = Await Me.LoadLookupsAsync()
@@ -425,7 +425,7 @@ Public Class ApplicationAuditionItemViewModelCollection
     Return ModelReply
   End Function
   Public Async Function GetItemsByExamBoardGradeAsync(ExamBoardGrade As System.Guid) As Task(Of ServerModelListReplyContext(Of ApplicationAuditionItemModel))
-    Dim ModelReply = Await New Proxy.ApplicationAuditionItemProxy(Me.UseMaster).GetApplicationAuditionItemByExamBoardGradeAsync(ExamBoardGrade)
+    Dim ModelReply = Await New DataProxy.ApplicationAuditionItemProxy(Me.UseMaster).GetApplicationAuditionItemByExamBoardGradeAsync(ExamBoardGrade)
     Await Me.LoadListAsync(ModelReply)
     If Not Me.IsDependancyViewModel Then
       Me.LookupsLoaded = Await Me.LoadLookupsAsync()
@@ -437,7 +437,7 @@ Public Class ApplicationAuditionItemViewModelCollection
   ''' GetItemsByExamBoardGradeAsync.
   ''' </summary>
   Public Async Function GetItemsByExamBoardGradeCurrentEstimateAsync(ExamBoardGradeCurrentEstimate As System.Guid) As Task(Of ServerModelListReplyContext(Of ApplicationAuditionItemModel))
-    Dim ModelReply = Await New Proxy.ApplicationAuditionItemProxy(Me.UseMaster).GetApplicationAuditionItemByExamBoardGradeCurrentEstimateAsync(ExamBoardGradeCurrentEstimate)
+    Dim ModelReply = Await New DataProxy.ApplicationAuditionItemProxy(Me.UseMaster).GetApplicationAuditionItemByExamBoardGradeCurrentEstimateAsync(ExamBoardGradeCurrentEstimate)
     Await Me.LoadListAsync(ModelReply)
     If Not Me.IsDependancyViewModel Then
       Me.LookupsLoaded = Await Me.LoadLookupsAsync()
@@ -445,7 +445,7 @@ Public Class ApplicationAuditionItemViewModelCollection
     Return ModelReply
   End Function
   Public Async Function GetItemsByGenreAsync(Genre As System.Guid) As Task(Of ServerModelListReplyContext(Of ApplicationAuditionItemModel))
-    Dim ModelReply = Await New Proxy.ApplicationAuditionItemProxy(Me.UseMaster).GetApplicationAuditionItemByGenreAsync(Genre)
+    Dim ModelReply = Await New DataProxy.ApplicationAuditionItemProxy(Me.UseMaster).GetApplicationAuditionItemByGenreAsync(Genre)
     Await Me.LoadListAsync(ModelReply)
     If Not Me.IsDependancyViewModel Then
       Me.LookupsLoaded = Await Me.LoadLookupsAsync()
@@ -453,7 +453,7 @@ Public Class ApplicationAuditionItemViewModelCollection
     Return ModelReply
   End Function
   Public Async Function GetItemsByLearningDurationAsync(LearningDuration As System.Guid) As Task(Of ServerModelListReplyContext(Of ApplicationAuditionItemModel))
-    Dim ModelReply = Await New Proxy.ApplicationAuditionItemProxy(Me.UseMaster).GetApplicationAuditionItemByLearningDurationAsync(LearningDuration)
+    Dim ModelReply = Await New DataProxy.ApplicationAuditionItemProxy(Me.UseMaster).GetApplicationAuditionItemByLearningDurationAsync(LearningDuration)
     Await Me.LoadListAsync(ModelReply)
     If Not Me.IsDependancyViewModel Then
       Me.LookupsLoaded = Await Me.LoadLookupsAsync()

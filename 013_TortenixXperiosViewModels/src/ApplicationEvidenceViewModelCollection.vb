@@ -52,7 +52,7 @@ Public Class ApplicationEvidenceViewModelCollection
         Dim serverReply As Core.ServerModelListReplyContext(Of Models.ApplicationEvidenceModel)
 
         Using proxy = New ApplicationEvidenceProxy(Me.UseMaster, False)
-            serverReply = Await proxy.GetApplicationEvidenceListAsync([Shared].ViewModels.XperiosViewModel.IncludeArchive, Offset, Take)
+            serverReply = Await proxy.GetApplicationEvidenceListAsync(XperiosViewModel.IncludeArchive, Offset, Take)
             ' Offset = Nothing compares the Integer with 0, so only the first page clears the list
             ' and later pages are appended.
             Await LoadListAsync(serverReply, Offset = Nothing)

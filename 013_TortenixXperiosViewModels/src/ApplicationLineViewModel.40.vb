@@ -66,7 +66,7 @@ Partial Public Class ApplicationLineViewModel
             ' The ?. operator gives Nothing when no applicant record is attached, so the
             ' description is Nothing rather than an error. The Visible check below then treats it
             ' as empty.
-            Return _TransferedFrom_TuitionApplicantLK?.DiscountDsc
+            Return m_TransferedFrom_TuitionApplicantLK?.DiscountDsc
         End Get
     End Property
     Public ReadOnly Property TransferedFrom_DiscountDsc_Label As String
@@ -128,7 +128,7 @@ Partial Public Class ApplicationLineViewModel
             ' Design-time samples are non-zero or non-empty, so the View-mode checks in the
             ' Visible properties keep these fields visible in the designer.
             If Bootstrapper.IsDesignMode Then Return 1
-            Return _TransferedFrom_TuitionApplicantLK?.Discount
+            Return m_TransferedFrom_TuitionApplicantLK?.Discount
         End Get
     End Property
     Public ReadOnly Property TransferedFrom_Discount_Formatted As String
@@ -200,7 +200,7 @@ Partial Public Class ApplicationLineViewModel
     Public ReadOnly Property TransferedFrom_SiblingDiscountType As String
         Get
             If Bootstrapper.IsDesignMode Then Return "(SiblingDiscountType Value)"
-            Return _TransferedFrom_TuitionApplicantLK?.SiblingDiscountType
+            Return m_TransferedFrom_TuitionApplicantLK?.SiblingDiscountType
         End Get
     End Property
     Public ReadOnly Property TransferedFrom_SiblingDiscountType_Label As String
@@ -254,7 +254,7 @@ Partial Public Class ApplicationLineViewModel
     Public ReadOnly Property TransferedFrom_SiblingDiscountValue As Single
         Get
             If Bootstrapper.IsDesignMode Then Return 1
-            Return _TransferedFrom_TuitionApplicantLK?.SiblingDiscountValue
+            Return m_TransferedFrom_TuitionApplicantLK?.SiblingDiscountValue
         End Get
     End Property
     Public ReadOnly Property TransferedFrom_SiblingDiscountValue_Formatted As String
@@ -321,7 +321,7 @@ Partial Public Class ApplicationLineViewModel
     Public ReadOnly Property TransferedFrom_SiblingDiscount As Decimal
         Get
             If Bootstrapper.IsDesignMode Then Return 1
-            Return _TransferedFrom_TuitionApplicantLK?.SiblingDiscount
+            Return m_TransferedFrom_TuitionApplicantLK?.SiblingDiscount
         End Get
     End Property
     Public ReadOnly Property TransferedFrom_SiblingDiscount_Formatted As String
@@ -389,7 +389,7 @@ Partial Public Class ApplicationLineViewModel
     Public ReadOnly Property TransferedFrom_MultiDiscountType As String
         Get
             If Bootstrapper.IsDesignMode Then Return "(MultiDiscountType Value)"
-            Return _TransferedFrom_TuitionApplicantLK?.MultiDiscountType
+            Return m_TransferedFrom_TuitionApplicantLK?.MultiDiscountType
         End Get
     End Property
     Public ReadOnly Property TransferedFrom_MultiDiscountType_Formatted As String
@@ -460,7 +460,7 @@ Partial Public Class ApplicationLineViewModel
     Public ReadOnly Property TransferedFrom_MultiDiscountValue As Single
         Get
             If Bootstrapper.IsDesignMode Then Return 1
-            Return _TransferedFrom_TuitionApplicantLK?.MultiDiscountValue
+            Return m_TransferedFrom_TuitionApplicantLK?.MultiDiscountValue
         End Get
     End Property
     Public ReadOnly Property TransferedFrom_MultiDiscountValue_Formatted As String
@@ -525,7 +525,7 @@ Partial Public Class ApplicationLineViewModel
     Public ReadOnly Property TransferedFrom_MultiDiscount As Decimal
         Get
             If Bootstrapper.IsDesignMode Then Return 1
-            Return _TransferedFrom_TuitionApplicantLK?.MultiDiscount
+            Return m_TransferedFrom_TuitionApplicantLK?.MultiDiscount
         End Get
     End Property
     Public ReadOnly Property TransferedFrom_MultiDiscount_Formatted As String
@@ -588,7 +588,7 @@ Partial Public Class ApplicationLineViewModel
     Public ReadOnly Property TransferedFrom_GoodsValue As Decimal
         Get
             If Bootstrapper.IsDesignMode Then Return 1
-            Return _TransferedFrom_TuitionApplicantLK?.GoodsValue
+            Return m_TransferedFrom_TuitionApplicantLK?.GoodsValue
         End Get
     End Property
     Public ReadOnly Property TransferedFrom_GoodsValue_Formatted As String
@@ -652,7 +652,7 @@ Partial Public Class ApplicationLineViewModel
     Public ReadOnly Property TransferedFrom_VATValue As Decimal
         Get
             If Bootstrapper.IsDesignMode Then Return 1
-            Return _TransferedFrom_TuitionApplicantLK?.VATValue
+            Return m_TransferedFrom_TuitionApplicantLK?.VATValue
         End Get
     End Property
     Public ReadOnly Property TransferedFrom_VATValue_Formatted As String
@@ -719,7 +719,7 @@ Partial Public Class ApplicationLineViewModel
             If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             ' The property is a Guid?, so ?. passes Nothing through when no applicant record is
             ' attached. The View-mode check then hides the field.
-            Return _TransferedFrom_TuitionApplicantLK?.LedgerCode
+            Return m_TransferedFrom_TuitionApplicantLK?.LedgerCode
         End Get
     End Property
     Public ReadOnly Property TransferedFrom_LedgerCode_Label As String
@@ -773,7 +773,7 @@ Partial Public Class ApplicationLineViewModel
     Public ReadOnly Property TransferedFrom_Narrative As String
         Get
             If Bootstrapper.IsDesignMode Then Return "(Narrative Value)"
-            Return _TransferedFrom_TuitionApplicantLK?.Narrative
+            Return m_TransferedFrom_TuitionApplicantLK?.Narrative
         End Get
     End Property
     Public ReadOnly Property TransferedFrom_Narrative_Label As String
@@ -829,7 +829,7 @@ Partial Public Class ApplicationLineViewModel
             If Bootstrapper.IsDesignMode Then Return CType("01-Jan-2000", Date)
             ' A missing applicant record or a missing date both give Nothing. That hides the field
             ' in View mode and formats as "".
-            Return _TransferedFrom_TuitionApplicantLK?.FinishDate
+            Return m_TransferedFrom_TuitionApplicantLK?.FinishDate
         End Get
     End Property
     Public ReadOnly Property TransferedFrom_FinishDate_Formatted As String
@@ -898,7 +898,7 @@ Partial Public Class ApplicationLineViewModel
     Public ReadOnly Property TransferedFrom_LeaveRequestNotificationDate As Date?
         Get
             If Bootstrapper.IsDesignMode Then Return CType("01-Jan-2000", Date)
-            Return _TransferedFrom_TuitionApplicantLK?.LeaveRequestNotificationDate
+            Return m_TransferedFrom_TuitionApplicantLK?.LeaveRequestNotificationDate
         End Get
     End Property
     Public ReadOnly Property TransferedFrom_LeaveRequestNotificationDate_Formatted As String
@@ -967,7 +967,7 @@ Partial Public Class ApplicationLineViewModel
         Get
             If Bootstrapper.IsDesignMode Then Return CType("01-Jan-2000", Date)
             ' Nothing flows through from a missing applicant record, the same as the other dates.
-            Return _TransferedFrom_TuitionApplicantLK?.LeaveRequestDate
+            Return m_TransferedFrom_TuitionApplicantLK?.LeaveRequestDate
         End Get
     End Property
 #End Region

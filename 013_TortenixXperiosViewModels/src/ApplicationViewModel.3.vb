@@ -8,6 +8,240 @@ Imports Tortenix.Xperios.Shared.ViewModels
 Partial Public Class ApplicationViewModel
     Inherits ListModifyItemBaseViewModel
 
+#Region "Lookup Lists"
+
+    ' The lists LoadLookupsAsync fills; the collection reads them by name through GetValue.
+    Public Property ActivityRateLK As List(Of LKActivityRateViewModel)
+        Get
+            Return m_ActivityRateLK
+        End Get
+        Set(value As List(Of LKActivityRateViewModel))
+            m_ActivityRateLK = value
+        End Set
+    End Property
+
+    Public Property BursaryLK As List(Of LKBursaryViewModel)
+        Get
+            Return m_BursaryLK
+        End Get
+        Set(value As List(Of LKBursaryViewModel))
+            m_BursaryLK = value
+        End Set
+    End Property
+
+    Public Property ExamBoardCentreLK As List(Of LKExamBoardCentreViewModel)
+        Get
+            Return m_ExamBoardCentreLK
+        End Get
+        Set(value As List(Of LKExamBoardCentreViewModel))
+            m_ExamBoardCentreLK = value
+        End Set
+    End Property
+
+    Public Property ExamBoardGradeLK As List(Of LKExamBoardGradeViewModel)
+        Get
+            Return m_ExamBoardGradeLK
+        End Get
+        Set(value As List(Of LKExamBoardGradeViewModel))
+            m_ExamBoardGradeLK = value
+        End Set
+    End Property
+
+    Public Property GenderLK As List(Of LKGenderViewModel)
+        Get
+            Return m_GenderLK
+        End Get
+        Set(value As List(Of LKGenderViewModel))
+            m_GenderLK = value
+        End Set
+    End Property
+
+    Public Property InterestSourceLK As List(Of LKInterestSourceViewModel)
+        Get
+            Return m_InterestSourceLK
+        End Get
+        Set(value As List(Of LKInterestSourceViewModel))
+            m_InterestSourceLK = value
+        End Set
+    End Property
+
+    Public Property TortenixFormLK As List(Of LKTortenixFormViewModel)
+        Get
+            Return m_TortenixFormLK
+        End Get
+        Set(value As List(Of LKTortenixFormViewModel))
+            m_TortenixFormLK = value
+        End Set
+    End Property
+
+    Public Property ResourceGroupLK As List(Of LKResourceGroupViewModel)
+        Get
+            Return m_ResourceGroupLK
+        End Get
+        Set(value As List(Of LKResourceGroupViewModel))
+            m_ResourceGroupLK = value
+        End Set
+    End Property
+
+    Public Property ServiceTypeLK As List(Of LKServiceTypeViewModel)
+        Get
+            Return m_ServiceTypeLK
+        End Get
+        Set(value As List(Of LKServiceTypeViewModel))
+            m_ServiceTypeLK = value
+        End Set
+    End Property
+
+    Public Property SubjectLK As List(Of LKSubjectViewModel)
+        Get
+            Return m_SubjectLK
+        End Get
+        Set(value As List(Of LKSubjectViewModel))
+            m_SubjectLK = value
+        End Set
+    End Property
+
+    Public Property VATCodeLK As List(Of LKVATCodeViewModel)
+        Get
+            Return m_VATCodeLK
+        End Get
+        Set(value As List(Of LKVATCodeViewModel))
+            m_VATCodeLK = value
+        End Set
+    End Property
+
+    Public ReadOnly Property AvailableActivityRateLK As List(Of LKActivityRateViewModel)
+        Get
+            Dim lkAvailable = GetAvailableLK(Of LKActivityRateViewModel)
+            If lkAvailable IsNot Nothing Then
+                Return lkAvailable.ToList
+            ElseIf Me.ActivityRateLK IsNot Nothing Then
+                Return FilterLookup(Of LKActivityRateViewModel)("ActivityRate", Me.ActivityRateLK)
+            Else
+                Return Nothing
+            End If
+        End Get
+    End Property
+
+    Public ReadOnly Property AvailableBursaryLK As List(Of LKBursaryViewModel)
+        Get
+            Dim lkAvailable = GetAvailableLK(Of LKBursaryViewModel)
+            If lkAvailable IsNot Nothing Then
+                Return lkAvailable.ToList
+            ElseIf Me.BursaryLK IsNot Nothing Then
+                Return FilterLookup(Of LKBursaryViewModel)("Bursary", Me.BursaryLK)
+            Else
+                Return Nothing
+            End If
+        End Get
+    End Property
+
+    Public ReadOnly Property AvailableExamBoardCentreLK As List(Of LKExamBoardCentreViewModel)
+        Get
+            Dim lkAvailable = GetAvailableLK(Of LKExamBoardCentreViewModel)
+            If lkAvailable IsNot Nothing Then
+                Return lkAvailable.ToList
+            ElseIf Me.ExamBoardCentreLK IsNot Nothing Then
+                Return FilterLookup(Of LKExamBoardCentreViewModel)("ExamBoardCentre", Me.ExamBoardCentreLK)
+            Else
+                Return Nothing
+            End If
+        End Get
+    End Property
+
+    Public ReadOnly Property AvailableExamBoardGradeLK As List(Of LKExamBoardGradeViewModel)
+        Get
+            Dim lkAvailable = GetAvailableLK(Of LKExamBoardGradeViewModel)
+            If lkAvailable IsNot Nothing Then
+                Return lkAvailable.ToList
+            ElseIf Me.ExamBoardGradeLK IsNot Nothing Then
+                Return FilterLookup(Of LKExamBoardGradeViewModel)("ExamBoardGrade", Me.ExamBoardGradeLK)
+            Else
+                Return Nothing
+            End If
+        End Get
+    End Property
+
+    Public ReadOnly Property AvailableGenderLK As List(Of LKGenderViewModel)
+        Get
+            Dim lkAvailable = GetAvailableLK(Of LKGenderViewModel)
+            If lkAvailable IsNot Nothing Then
+                Return lkAvailable.ToList
+            ElseIf Me.GenderLK IsNot Nothing Then
+                Return FilterLookup(Of LKGenderViewModel)("Gender", Me.GenderLK)
+            Else
+                Return Nothing
+            End If
+        End Get
+    End Property
+
+    Public ReadOnly Property AvailableInterestSourceLK As List(Of LKInterestSourceViewModel)
+        Get
+            Dim lkAvailable = GetAvailableLK(Of LKInterestSourceViewModel)
+            If lkAvailable IsNot Nothing Then
+                Return lkAvailable.ToList
+            ElseIf Me.InterestSourceLK IsNot Nothing Then
+                Return FilterLookup(Of LKInterestSourceViewModel)("InterestSource", Me.InterestSourceLK)
+            Else
+                Return Nothing
+            End If
+        End Get
+    End Property
+
+    Public ReadOnly Property AvailableTortenixFormLK As List(Of LKTortenixFormViewModel)
+        Get
+            Dim lkAvailable = GetAvailableLK(Of LKTortenixFormViewModel)
+            If lkAvailable IsNot Nothing Then
+                Return lkAvailable.ToList
+            ElseIf Me.TortenixFormLK IsNot Nothing Then
+                Return FilterLookup(Of LKTortenixFormViewModel)("TortenixForm", Me.TortenixFormLK)
+            Else
+                Return Nothing
+            End If
+        End Get
+    End Property
+
+    Public ReadOnly Property AvailableResourceGroupLK As List(Of LKResourceGroupViewModel)
+        Get
+            Dim lkAvailable = GetAvailableLK(Of LKResourceGroupViewModel)
+            If lkAvailable IsNot Nothing Then
+                Return lkAvailable.ToList
+            ElseIf Me.ResourceGroupLK IsNot Nothing Then
+                Return FilterLookup(Of LKResourceGroupViewModel)("ResourceGroup", Me.ResourceGroupLK)
+            Else
+                Return Nothing
+            End If
+        End Get
+    End Property
+
+    Public ReadOnly Property AvailableServiceTypeLK As List(Of LKServiceTypeViewModel)
+        Get
+            Dim lkAvailable = GetAvailableLK(Of LKServiceTypeViewModel)
+            If lkAvailable IsNot Nothing Then
+                Return lkAvailable.ToList
+            ElseIf Me.ServiceTypeLK IsNot Nothing Then
+                Return FilterLookup(Of LKServiceTypeViewModel)("ServiceType", Me.ServiceTypeLK)
+            Else
+                Return Nothing
+            End If
+        End Get
+    End Property
+
+    Public ReadOnly Property AvailableSubjectLK As List(Of LKSubjectViewModel)
+        Get
+            Dim lkAvailable = GetAvailableLK(Of LKSubjectViewModel)
+            If lkAvailable IsNot Nothing Then
+                Return lkAvailable.ToList
+            ElseIf Me.SubjectLK IsNot Nothing Then
+                Return FilterLookup(Of LKSubjectViewModel)("Subject", Me.SubjectLK)
+            Else
+                Return Nothing
+            End If
+        End Get
+    End Property
+
+#End Region
+
 #Region "VATCodeLK Lookups"
 
     ''' <summary>

@@ -374,7 +374,7 @@ Partial Public Class ApplicationViewModel
             Me.LookupsLoaded = Await Me.LoadLookupsAsync()
         End If
         Me.BeforeGetItem()
-        Dim reply As ServerModelReplyContext(Of ApplicationModel) = Await New ApplicationProxy(Me.UseMaster, False).GetApplicationAsync(ID, Me.IncludeDependantsMask)
+        Dim reply As ServerModelReplyContext(Of ApplicationModel) = Await New ApplicationProxy(Me.UseMaster, False).GetApplicationModelAsync(ID, Me.IncludeDependantsMask)
         If reply.Success Then
             ' A successful reply with no model is turned into a not-found failure. It returns
             ' before ItemModel is assigned, so the current model stays in place.

@@ -53,7 +53,7 @@ Partial Public Class ApplicationViewModel
         ' A failed before-update check returns before anything is sent to the data service.
         If (Not loRepCtx.Success) Then Return loRepCtx
 
-        loRepCtx = Await New ApplicationProxy(Me.UseMaster, False).UpdateApplicationAsync(Me.ItemModel)
+        loRepCtx = Await New ApplicationProxy(Me.UseMaster, False).UpdateApplicationModelAsync(Me.ItemModel)
 
         If (Not loRepCtx.Success) Then Return loRepCtx
 

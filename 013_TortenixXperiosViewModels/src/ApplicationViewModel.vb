@@ -46,6 +46,36 @@ Partial Public Class ApplicationViewModel
         End Set
     End Property
 
+    ''' <summary>
+    ''' Attach adds this item to the parent's VmList, so a parent collection must be supplied
+    ''' whenever Attach is True.
+    ''' </summary>
+    Public Sub New(ByVal ParentCollection As ApplicationViewModelCollection, ByVal Attach As Boolean, ByVal ItemModel As IBaseModel, Optional LKViewModel As ILKBaseViewModel = Nothing, Optional ComplexViewModel As Boolean = True)
+        MyBase.New()
+        Me.ParentListCollection = ParentCollection
+        Me.ItemModelBase = ItemModel
+        Me.LKViewModel = LKViewModel
+        Me.Attached = Attach
+        Me.ComplexViewModel = ComplexViewModel
+        If Attach = True Then
+            Me.ParentCollection.VmList.Add(Me)
+        End If
+        ItemTypeDsc = "Applications"
+        InitialiseViewModel()
+    End Sub
+
+    ''' <summary>
+    ''' The application's lines, made on first use as a dependant list of this application.
+    ''' </summary>
+    Public ReadOnly Property ApplicationLineViewModelCollection As ApplicationLineViewModelCollection
+        Get
+            If _ApplicationLineViewModelCollection Is Nothing Then
+                _ApplicationLineViewModelCollection = New ApplicationLineViewModelCollection(Me, Nothing, Me, True)
+            End If
+            Return _ApplicationLineViewModelCollection
+        End Get
+    End Property
+
     'Now for every property in 'Model' create a property in the viewmodel
     '  Primatives/Value/String should be implemented using 'Me.ItemModel'
     '  Child Models should be implemented using a child viewmodel which references the child model

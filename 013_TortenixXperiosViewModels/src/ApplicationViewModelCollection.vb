@@ -286,7 +286,7 @@ Public Class ApplicationViewModelCollection
   ''' items stay and the reply is returned unchanged.
   ''' </summary>
   Public Async Function GetItemAsync(ID As Guid, ApplicationDependantsFlag As Xperios.Models.ApplicationDependantEnum) As Task(Of ServerReplyContext)
-    Dim Reply As ServerModelReplyContext(Of ApplicationModel) = Await New ApplicationProxy(UseMaster).GetApplicationAsync(ID, ApplicationDependantsFlag)
+    Dim Reply As ServerModelReplyContext(Of ApplicationModel) = Await New ApplicationProxy(UseMaster).GetApplicationModelAsync(ID, ApplicationDependantsFlag)
     If Reply.Success AndAlso Reply.Model IsNot Nothing Then
       VmList.Clear()
       Dim NewVM As ApplicationViewModel = New ApplicationViewModel(Me, True, Reply.Model)
@@ -294,7 +294,7 @@ Public Class ApplicationViewModelCollection
       ' This is a bitwise And on the dependants flag. Lines are loaded only when the
       ' ApplicationLine bit is set, for example when the flag has both ApplicationLine and another
       ' bit.
-      If (ApplicationDependantsFlag And Models.ApplicationDependantEnum.ApplicationLine) Then
+      If (ApplicationDependantsFlag And Models.ApplicationDependantEnum.ApplicationLineModel) Then
         Await NewVM.ApplicationLineViewModelCollection.LoadDependantListAsync(Reply.Model.ApplicationLineModels)
       End If
       ' Lookups are fetched once per collection, and only when it owns its pick lists. A later
@@ -313,7 +313,7 @@ Public Class ApplicationViewModelCollection
     Using Proxy As New ApplicationProxy(UseMaster)
       ' Whether archived applications are included comes from the shared
       ' XperiosViewModel.IncludeArchive setting, not from a parameter.
-      Dim Reply As ServerModelListReplyContext(Of ApplicationModel) = Await Proxy.GetApplicationListAsync(Xperios.ViewModels.XperiosViewModel.IncludeArchive, Offset, Take)
+      Dim Reply As ServerModelListReplyContext(Of ApplicationModel) = Await Proxy.GetApplicationModelListAsync(Xperios.ViewModels.XperiosViewModel.IncludeArchive, Offset, Take)
       ' Paging works by clearing only on the first page. Offset 0, Take 50 replaces the list.
       ' Offset 50, Take 50 then appends the next 50 to it.
       Await LoadListAsync(Reply, (Offset = 0))
@@ -325,7 +325,7 @@ Public Class ApplicationViewModelCollection
   ''' Unlike GetListAsync, this always replaces the whole list and loads lookups after the items.
   ''' </summary>
   Public Async Function GetItemsByInvoiceTransIDAsync(InvoiceTransID As Guid, Optional IncludeApplicationDependantsMask As Int32 = 0) As Task(Of ServerModelListReplyContext(Of ApplicationModel))
-    Dim Reply As ServerModelListReplyContext(Of ApplicationModel) = Await New ApplicationProxy(UseMaster).GetApplicationByInvoiceTransIDAsync(InvoiceTransID, IncludeApplicationDependantsMask)
+    Dim Reply As ServerModelListReplyContext(Of ApplicationModel) = Await New ApplicationProxy(UseMaster).GetApplicationModelListByInvoiceTransIDAsync(InvoiceTransID, IncludeApplicationDependantsMask)
     Await LoadListAsync(Reply, True)
     If IsDependancyViewModel = False AndAlso LookupsLoaded = False Then
       LookupsLoaded = Await LoadLookupsAsync()
@@ -334,7 +334,7 @@ Public Class ApplicationViewModelCollection
   End Function
 
   Public Async Function GetItemsByInterestSourceAsync(InterestSource As Guid, Optional IncludeApplicationDependantsMask As Int32 = 0) As Task(Of ServerModelListReplyContext(Of ApplicationModel))
-    Dim Reply As ServerModelListReplyContext(Of ApplicationModel) = Await New ApplicationProxy(UseMaster).GetApplicationByInterestSourceAsync(InterestSource, IncludeApplicationDependantsMask)
+    Dim Reply As ServerModelListReplyContext(Of ApplicationModel) = Await New ApplicationProxy(UseMaster).GetApplicationModelListByInterestSourceAsync(InterestSource, IncludeApplicationDependantsMask)
     Await LoadListAsync(Reply, True)
     If IsDependancyViewModel = False AndAlso LookupsLoaded = False Then
       LookupsLoaded = Await LoadLookupsAsync()
@@ -547,7 +547,7 @@ Public Class ApplicationViewModelCollection
     ' With nothing to send, no server call or after-update code runs, and parent progress is not
     ' advanced. The process step below still runs.
     If UpdateList.Count > 0 Then
-      Reply = Await Proxy.UpdateApplicationListAsync(UpdateList)
+      Reply = Await Proxy.UpdateApplicationModelListAsync(UpdateList)
 
       For Each VM As ApplicationViewModel In VmList.Where(Function(x) x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.WasAddedOrModifiedOrDeleted)
         ' Reply is overwritten here, so the result of the list update is replaced by the result of

@@ -21,12 +21,12 @@ Partial Public Class AuditionApplicantItemViewModelCollection
             ' On failure the server's reply is passed back as is, and the Using block still
             ' disposes the proxy.
             If rp.Success = False Then Return rp.ToServerReplyContext()
-            For Each ms In rp.ModelList
+            For Each ms As LKAuditionApplicantItemModel In rp.ModelList
                 If ClearList = False Then
                     ' An item whose AuditionApplicantItemId is already in the list is skipped.
                     ' The scan is linear, so appending m items to n costs about n×m
                     ' comparisons, e.g. 200×50 = 10,000.
-                    If Me.VmList.Any(Function(x) x.AuditionApplicantItemId = ms.AuditionApplicantItemId) Then Continue For
+                    If Me.VmList.Any(Function(x) x.AuditionApplicantItem = ms.AuditionApplicantItem) Then Continue For
                 End If
                 ' Each item is awaited in turn, so items load one at a time in reply order.
                 Await New AuditionApplicantItemViewModel(Me, True, Nothing, New LKAuditionApplicantItemViewModel() With {.LKAuditionApplicantItemModel = ms}, False).InitialiseDataloadAsync()
@@ -49,9 +49,9 @@ Partial Public Class AuditionApplicantItemViewModelCollection
         Using da As New AuditionApplicantItemProxy(Me.UseMaster, False)
             Dim rp = Await da.AuditionApplicantItemLookupByAuditionItemAsync(AuditionItem)
             If rp.Success = False Then Return rp.ToServerReplyContext()
-            For Each ms In rp.ModelList
+            For Each ms As LKAuditionApplicantItemModel In rp.ModelList
                 If ClearList = False Then
-                    If Me.VmList.Any(Function(x) x.AuditionApplicantItemId = ms.AuditionApplicantItemId) Then Continue For
+                    If Me.VmList.Any(Function(x) x.AuditionApplicantItem = ms.AuditionApplicantItem) Then Continue For
                 End If
                 Await New AuditionApplicantItemViewModel(Me, True, Nothing, New LKAuditionApplicantItemViewModel() With {.LKAuditionApplicantItemModel = ms}, False).InitialiseDataloadAsync()
             Next
@@ -72,9 +72,9 @@ Partial Public Class AuditionApplicantItemViewModelCollection
         Using da As New AuditionApplicantItemProxy(Me.UseMaster, False)
             Dim rp = Await da.AuditionApplicantItemLookupByExamBoardAsync(ExamBoard)
             If rp.Success = False Then Return rp.ToServerReplyContext()
-            For Each ms In rp.ModelList
+            For Each ms As LKAuditionApplicantItemModel In rp.ModelList
                 If ClearList = False Then
-                    If Me.VmList.Any(Function(x) x.AuditionApplicantItemId = ms.AuditionApplicantItemId) Then Continue For
+                    If Me.VmList.Any(Function(x) x.AuditionApplicantItem = ms.AuditionApplicantItem) Then Continue For
                 End If
                 Await New AuditionApplicantItemViewModel(Me, True, Nothing, New LKAuditionApplicantItemViewModel() With {.LKAuditionApplicantItemModel = ms}, False).InitialiseDataloadAsync()
             Next
@@ -95,9 +95,9 @@ Partial Public Class AuditionApplicantItemViewModelCollection
         Using da As New AuditionApplicantItemProxy(Me.UseMaster, False)
             Dim rp = Await da.AuditionApplicantItemLookupByExamBoardGradeAsync(ExamBoardGrade)
             If rp.Success = False Then Return rp.ToServerReplyContext()
-            For Each ms In rp.ModelList
+            For Each ms As LKAuditionApplicantItemModel In rp.ModelList
                 If ClearList = False Then
-                    If Me.VmList.Any(Function(x) x.AuditionApplicantItemId = ms.AuditionApplicantItemId) Then Continue For
+                    If Me.VmList.Any(Function(x) x.AuditionApplicantItem = ms.AuditionApplicantItem) Then Continue For
                 End If
                 Await New AuditionApplicantItemViewModel(Me, True, Nothing, New LKAuditionApplicantItemViewModel() With {.LKAuditionApplicantItemModel = ms}, False).InitialiseDataloadAsync()
             Next

@@ -635,19 +635,19 @@ Partial Public Class AuditionApplicantViewModel
                 ' member listed here displays as empty text. That includes the 0 returned
                 ' without an invoice, unless some member has that value.
                 Select Case InvoiceTransID_InvoiceType
-                    Case Invoicing.Enums.InvoiceTypeEnum.YearlyInvoice
+                    Case DLInvoiceModel.InvoiceTypeEnum.YearlyInvoice
                         _result = "Yearly Invoice"
-                    Case Invoicing.Enums.InvoiceTypeEnum.AuditionInvoice
+                    Case DLInvoiceModel.InvoiceTypeEnum.AuditionInvoice
                         _result = "Audition"
-                    Case Invoicing.Enums.InvoiceTypeEnum.EventInvoice
+                    Case DLInvoiceModel.InvoiceTypeEnum.EventInvoice
                         _result = "Event"
-                    Case Invoicing.Enums.InvoiceTypeEnum.StudyInvoice
+                    Case DLInvoiceModel.InvoiceTypeEnum.StudyInvoice
                         _result = "Study"
-                    Case Invoicing.Enums.InvoiceTypeEnum.ExamSessionInvoice
+                    Case DLInvoiceModel.InvoiceTypeEnum.ExamSessionInvoice
                         _result = "Exams Sessions"
-                    Case Invoicing.Enums.InvoiceTypeEnum.ResourcePurchase
+                    Case DLInvoiceModel.InvoiceTypeEnum.ResourcePurchase
                         _result = "Resource Purchase"
-                    Case Invoicing.Enums.InvoiceTypeEnum.TermlyInvoice
+                    Case DLInvoiceModel.InvoiceTypeEnum.TermlyInvoice
                         _result = "Termly Invoice"
                     Case Else
                         _result = ""

@@ -27,7 +27,7 @@ Partial Public Class AuditionApplicantViewModelCollection
                 ' This check runs only when appending. Every listed item must be an
                 ' AuditionApplicantViewModel or the cast throws. The scan is linear for each reply
                 ' row.
-                If ClearList = False AndAlso VmList.Any(Function(x) DirectCast(x, AuditionApplicantViewModel).LKAuditionApplicantModel.AuditionApplicantID = M.AuditionApplicantID) Then
+                If ClearList = False AndAlso VmList.Any(Function(x) DirectCast(x, AuditionApplicantViewModel).AuditionApplicant = M.AuditionApplicant) Then
                     Continue For
                 End If
 
@@ -58,7 +58,7 @@ Partial Public Class AuditionApplicantViewModelCollection
 
             'update VM list
             For Each M As LKAuditionApplicantModel In Reply.ModelList
-                If ClearList = False AndAlso VmList.Any(Function(x) DirectCast(x, AuditionApplicantViewModel).LKAuditionApplicantModel.AuditionApplicantID = M.AuditionApplicantID) Then
+                If ClearList = False AndAlso VmList.Any(Function(x) DirectCast(x, AuditionApplicantViewModel).AuditionApplicant = M.AuditionApplicant) Then
                     Continue For
                 End If
 
@@ -88,7 +88,7 @@ Partial Public Class AuditionApplicantViewModelCollection
 
             'update VM list
             For Each M As LKAuditionApplicantModel In Reply.ModelList
-                If ClearList = False AndAlso VmList.Any(Function(x) DirectCast(x, AuditionApplicantViewModel).LKAuditionApplicantModel.AuditionApplicantID = M.AuditionApplicantID) Then
+                If ClearList = False AndAlso VmList.Any(Function(x) DirectCast(x, AuditionApplicantViewModel).AuditionApplicant = M.AuditionApplicant) Then
                     Continue For
                 End If
 
@@ -118,7 +118,7 @@ Partial Public Class AuditionApplicantViewModelCollection
 
             'update VM list
             For Each M As LKAuditionApplicantModel In Reply.ModelList
-                If ClearList = False AndAlso VmList.Any(Function(x) DirectCast(x, AuditionApplicantViewModel).LKAuditionApplicantModel.AuditionApplicantID = M.AuditionApplicantID) Then
+                If ClearList = False AndAlso VmList.Any(Function(x) DirectCast(x, AuditionApplicantViewModel).AuditionApplicant = M.AuditionApplicant) Then
                     Continue For
                 End If
 

@@ -14,7 +14,7 @@ Partial Public Class AuditionApplicantViewModelCollection
             If RC.Success Then
                 Dim NewVM As AuditionApplicantViewModel
                 For Each NewModel In RC.ModelList
-                    If ClearList OrElse VmList.Any(Function(CurrentVM) CurrentVM.PupilActivityID = NewModel.LKAuditionApplicantID) = False Then
+                    If ClearList OrElse VmList.Any(Function(CurrentVM) DirectCast(CurrentVM, AuditionApplicantViewModel).AuditionApplicant = NewModel.AuditionApplicant) = False Then
                         NewVM = New AuditionApplicantViewModel(Me, True, Nothing, New LKAuditionApplicantViewModel With {
                                     .LKAuditionApplicantModel = NewModel
                                 }, False)
@@ -37,7 +37,7 @@ Partial Public Class AuditionApplicantViewModelCollection
             If RC.Success Then
                 Dim NewVM As AuditionApplicantViewModel
                 For Each NewModel In RC.ModelList
-                    If ClearList OrElse VmList.Any(Function(CurrentVM) CurrentVM.PupilActivityID = NewModel.LKAuditionApplicantID) = False Then
+                    If ClearList OrElse VmList.Any(Function(CurrentVM) DirectCast(CurrentVM, AuditionApplicantViewModel).AuditionApplicant = NewModel.AuditionApplicant) = False Then
                         NewVM = New AuditionApplicantViewModel(Me, True, Nothing, New LKAuditionApplicantViewModel With {
                                     .LKAuditionApplicantModel = NewModel
                                 }, False)
@@ -60,7 +60,7 @@ Partial Public Class AuditionApplicantViewModelCollection
             If RC.Success Then
                 Dim NewVM As AuditionApplicantViewModel
                 For Each NewModel In RC.ModelList
-                    If ClearList OrElse VmList.Any(Function(CurrentVM) CurrentVM.PupilActivityID = NewModel.LKAuditionApplicantID) = False Then
+                    If ClearList OrElse VmList.Any(Function(CurrentVM) DirectCast(CurrentVM, AuditionApplicantViewModel).AuditionApplicant = NewModel.AuditionApplicant) = False Then
                         NewVM = New AuditionApplicantViewModel(Me, True, Nothing, New LKAuditionApplicantViewModel With {
                                     .LKAuditionApplicantModel = NewModel
                                 }, False)
@@ -83,7 +83,7 @@ Partial Public Class AuditionApplicantViewModelCollection
             If RC.Success Then
                 Dim NewVM As AuditionApplicantViewModel
                 For Each NewModel In RC.ModelList
-                    If ClearList OrElse VmList.Any(Function(CurrentVM) CurrentVM.PupilActivityID = NewModel.LKAuditionApplicantID) = False Then
+                    If ClearList OrElse VmList.Any(Function(CurrentVM) DirectCast(CurrentVM, AuditionApplicantViewModel).AuditionApplicant = NewModel.AuditionApplicant) = False Then
                         NewVM = New AuditionApplicantViewModel(Me, True, Nothing, New LKAuditionApplicantViewModel With {
                                     .LKAuditionApplicantModel = NewModel
                                 }, False)

@@ -31,7 +31,7 @@ Partial Public Class AuditionApplicantViewModelCollection
                     ' Every item in VmList must be an AuditionApplicantViewModel, or this cast
                     ' throws InvalidCastException. Each lookup scans the whole list, so adding
                     ' 50 rows to 200 existing entries makes up to 10,000 comparisons.
-                    If VmList.Any(Function(a) DirectCast(a, AuditionApplicantViewModel).ModelID = Lookup.AuditionApplicantID) Then
+                    If VmList.Any(Function(a) DirectCast(a, AuditionApplicantViewModel).AuditionApplicant = Lookup.AuditionApplicant) Then
                         Continue For
                     End If
                 End If
@@ -64,7 +64,7 @@ Partial Public Class AuditionApplicantViewModelCollection
             For Each Lookup In rpl.ModelList
                 If Not ClearList Then
                     ' Every item must be an AuditionApplicantViewModel, or this cast throws.
-                    If VmList.Any(Function(a) DirectCast(a, AuditionApplicantViewModel).ModelID = Lookup.AuditionApplicantID) Then
+                    If VmList.Any(Function(a) DirectCast(a, AuditionApplicantViewModel).AuditionApplicant = Lookup.AuditionApplicant) Then
                         Continue For
                     End If
                 End If
@@ -94,7 +94,7 @@ Partial Public Class AuditionApplicantViewModelCollection
             For Each Lookup In rpl.ModelList
                 If Not ClearList Then
                     ' Every item must be an AuditionApplicantViewModel, or this cast throws.
-                    If VmList.Any(Function(a) DirectCast(a, AuditionApplicantViewModel).ModelID = Lookup.AuditionApplicantID) Then
+                    If VmList.Any(Function(a) DirectCast(a, AuditionApplicantViewModel).AuditionApplicant = Lookup.AuditionApplicant) Then
                         Continue For
                     End If
                 End If

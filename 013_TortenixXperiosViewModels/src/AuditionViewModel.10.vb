@@ -242,7 +242,7 @@ Partial Public Class AuditionViewModel
                 ' These are the available genres not yet on the audition, ordered by Position. The
                 ' result is Nothing, not an empty list, when either source is missing, and a new
                 ' list is built on each read.
-                Return (From x In AvailableGenreLK.Where(Function(x) Not AuditionGenreViewModelCollection.VmFilteredList.Any(Function(a) a.Genre = x.LKGenre))).OrderBy(Function(x) x.Position).ToList
+                Return (From x In AvailableGenreLK.Where(Function(x) Not AuditionGenreViewModelCollection.VmFilteredList.Any(Function(a) a.Genre = x.ID))).OrderBy(Function(x) x.Position).ToList
             End If
             Return Nothing
         End Get
@@ -264,7 +264,7 @@ Partial Public Class AuditionViewModel
             If AvailableSubjectLK IsNot Nothing AndAlso AuditionSubjectViewModelCollection IsNot Nothing Then
                 ' These are the available subjects not yet on the audition, ordered by the
                 ' LKSubject key rather than by name.
-                Return (From x In AvailableSubjectLK Where Not AuditionSubjectViewModelCollection.VmFilteredList.Any(Function(y) y.Subject = x.LKSubject)).OrderBy(Function(x) x.LKSubject).ToList
+                Return (From x In AvailableSubjectLK Where Not AuditionSubjectViewModelCollection.VmFilteredList.Any(Function(y) y.Subject = x.ID)).OrderBy(Function(x) x.ID).ToList
             End If
             Return Nothing
         End Get
@@ -286,7 +286,7 @@ Partial Public Class AuditionViewModel
             If AvailableExamBoardLK IsNot Nothing AndAlso AuditionExamBoardViewModelCollection IsNot Nothing Then
                 ' These are the available exam boards not yet on the audition, ordered by
                 ' ExamBoardName.
-                Return (From x In AvailableExamBoardLK.Where(Function(x) Not AuditionExamBoardViewModelCollection.VmFilteredList.Any(Function(a) a.ExamBoard = x.LKExamBoard)) Order By x.ExamBoardName).ToList
+                Return (From x In AvailableExamBoardLK.Where(Function(x) Not AuditionExamBoardViewModelCollection.VmFilteredList.Any(Function(a) a.ExamBoard = x.ID)) Order By x.ExamBoardName).ToList
             End If
             Return Nothing
         End Get

@@ -47,7 +47,7 @@ Partial Public Class AuditionViewModel
             ' Raised after the list is assigned so the available list and the display name are
             ' re-read against the new list.
             Me.RaisePropertyChanged(NameOf(Me.AvailableAcademicYearLK))
-            Me.RaisePropertyChanged(NameOf(Me.AcademicYear_DisplayName))
+            Me.RaisePropertyChanged("AcademicYear_DisplayName")
 
             Dim lk2 = Await (New DataProxy.ActivityLevelProxy(Me.UseMaster, False)).ActivityLevelLookupAsync("").ConfigureAwait(False)
 
@@ -63,7 +63,7 @@ Partial Public Class AuditionViewModel
             End If
 
             Me.RaisePropertyChanged(NameOf(Me.AvailableActivityLevelLK))
-            Me.RaisePropertyChanged(NameOf(Me.ActivityLevel_DisplayName))
+            Me.RaisePropertyChanged("ActivityLevel_DisplayName")
 
             Dim lk3 = Await (New DataProxy.ActivitySectionProxy(Me.UseMaster, False)).ActivitySectionLookupAsync("").ConfigureAwait(False)
 
@@ -79,7 +79,7 @@ Partial Public Class AuditionViewModel
             End If
 
             Me.RaisePropertyChanged(NameOf(Me.AvailableActivitySectionLK))
-            Me.RaisePropertyChanged(NameOf(Me.ActivitySection_DisplayName))
+            Me.RaisePropertyChanged("ActivitySection_DisplayName")
 
             Dim lk4 = Await (New DataProxy.ExamBoardProxy(Me.UseMaster, False)).ExamBoardLookupAsync("").ConfigureAwait(False)
 
@@ -127,7 +127,7 @@ Partial Public Class AuditionViewModel
             End If
 
             Me.RaisePropertyChanged(NameOf(Me.AvailableLedgerCodeLK))
-            Me.RaisePropertyChanged(NameOf(Me.LedgerCode_DisplayName))
+            Me.RaisePropertyChanged("LedgerCode_DisplayName")
 
             Dim lk7 = Await (New DataProxy.TortenixFormProxy(Me.UseMaster, False)).TortenixFormLookupAsync("").ConfigureAwait(False)
 
@@ -144,8 +144,8 @@ Partial Public Class AuditionViewModel
 
             Me.RaisePropertyChanged(NameOf(Me.AvailableTortenixFormLK))
             ' Both form display names are refreshed from the same form list.
-            Me.RaisePropertyChanged(NameOf(Me.AdditionalInformationForm_DisplayName))
-            Me.RaisePropertyChanged(NameOf(Me.AuditionResultForm_DisplayName))
+            Me.RaisePropertyChanged("AdditionalInformationForm_DisplayName")
+            Me.RaisePropertyChanged("AuditionResultForm_DisplayName")
 
             Dim lk8 = Await (New DataProxy.ServiceTypeProxy(Me.UseMaster, False)).ServiceTypeLookupAsync("").ConfigureAwait(False)
 
@@ -161,7 +161,7 @@ Partial Public Class AuditionViewModel
             End If
 
             Me.RaisePropertyChanged(NameOf(Me.AvailableServiceTypeLK))
-            Me.RaisePropertyChanged(NameOf(Me.ServiceType_DisplayName))
+            Me.RaisePropertyChanged("ServiceType_DisplayName")
 
             Dim lk9 = Await (New DataProxy.SubjectProxy(Me.UseMaster, False)).SubjectLookupAsync("").ConfigureAwait(False)
 
@@ -192,7 +192,7 @@ Partial Public Class AuditionViewModel
             End If
 
             Me.RaisePropertyChanged(NameOf(Me.AvailableVATCodeLK))
-            Me.RaisePropertyChanged(NameOf(Me.VATCode_DisplayName))
+            Me.RaisePropertyChanged("VATCode_DisplayName")
 
         End If
 

@@ -101,6 +101,31 @@ Partial Public Class AuditionViewModel
         End Set
     End Property
 
+    Public Property AuditionResultForm_TortenixFormLK As LKTortenixFormViewModel
+        Get
+            If Not AuditionResultForm.HasValue Then Return Nothing
+            If TortenixFormLK Is Nothing Then Return Nothing
+            ' The cached entry is kept while its ID equals AuditionResultForm; otherwise the list is searched again.
+            If m_AuditionResultForm_TortenixFormLK Is Nothing OrElse m_AuditionResultForm_TortenixFormLK.ID <> AuditionResultForm Then
+                For Each lookupItem As LKTortenixFormViewModel In TortenixFormLK
+                    If lookupItem.ID = AuditionResultForm Then
+                        m_AuditionResultForm_TortenixFormLK = lookupItem
+                        Exit For
+                    End If
+                Next
+            End If
+            Return m_AuditionResultForm_TortenixFormLK
+        End Get
+        Set(value As LKTortenixFormViewModel)
+            ' Setting Nothing clears the cached entry and leaves AuditionResultForm as it is.
+            m_AuditionResultForm_TortenixFormLK = value
+            If m_AuditionResultForm_TortenixFormLK IsNot Nothing AndAlso (AuditionResultForm Is Nothing OrElse AuditionResultForm <> m_AuditionResultForm_TortenixFormLK.ID) Then
+                AuditionResultForm = m_AuditionResultForm_TortenixFormLK.ID
+                Modified = True
+            End If
+        End Set
+    End Property
+
     Public Property LedgerCode_LedgerCodeLK As LKLedgerCodeViewModel
         Get
             If LedgerCodeLK Is Nothing Then Return Nothing

@@ -201,7 +201,7 @@ Partial Public Class BookingLineViewModel
                     ' Outside Single view the field always shows. Only Single view hides an empty
                     ' value.
                     Select Case ViewMode
-                        Case Interfaces.ViewModes.Single
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
                             Select Case ActivityRate_ActivityRateChargeBasis
                                 ' Nothing from an unlinked rate also takes this branch, because VB
                                 ' string equality treats Nothing as equal to "". In Single view,
@@ -412,7 +412,7 @@ Partial Public Class BookingLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
                     Select Case ViewMode
-                        Case Interfaces.ViewModes.Single
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
                             Select Case ActivityRate_ActivityPlanType
                                 ' As with the charge basis, both Nothing and "" count as empty
                                 ' here, so a missing rate hides the plan type in Single view.
@@ -586,7 +586,7 @@ Partial Public Class BookingLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
                     Select Case ViewMode
-                        Case Interfaces.ViewModes.Single
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
                             Select Case ActivityRate_Duration
                                 ' A missing rate also comes through as 0. In Single view, a stored
                                 ' Duration of 0 and no linked rate both hide the field, and the
@@ -710,7 +710,7 @@ Partial Public Class BookingLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
                     Select Case ViewMode
-                        Case Interfaces.ViewModes.Single
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
                             Select Case ActivityRate_ContactTimeEquiv
                                 ' This is exact equality on a Single, so only 0.0 hides the field.
                                 ' A small stored value such as 0.01 is still shown.
@@ -768,7 +768,7 @@ Partial Public Class BookingLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
                     Select Case ViewMode
-                        Case Interfaces.ViewModes.Single
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
                             ' A band of 0 pupils, or no linked rate, hides the field in Single
                             ' view.
                             Select Case ActivityRate_ContactTimeBand1Pupils
@@ -838,7 +838,7 @@ Partial Public Class BookingLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
                     Select Case ViewMode
-                        Case Interfaces.ViewModes.Single
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
                             ' Exact comparison with 0 on a Single: only a duration of exactly 0.0,
                             ' or no linked rate, hides band 1 in Single view.
                             Select Case ActivityRate_ContactTimeBand1Duration
@@ -908,7 +908,7 @@ Partial Public Class BookingLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
                     Select Case ViewMode
-                        Case Interfaces.ViewModes.Single
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
                             ' Exact comparison with 0 on a Single: only a duration of exactly 0.0,
                             ' or no linked rate, hides band 2 in Single view.
                             Select Case ActivityRate_ContactTimeBand2Duration

@@ -27,7 +27,7 @@ Partial Public Class BookingLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case ViewAllBase.enumViewMode.Detail : If TransferedFrom_ContactTimeBand2Duration = 0 Then Return False Else Return True
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode : If TransferedFrom_ContactTimeBand2Duration = 0 Then Return False Else Return True
                         Case Else : Return True
                     End Select
             End Select
@@ -61,7 +61,7 @@ Partial Public Class BookingLineViewModel
                     Select Case ViewMode
                         ' A missing applicant lookup gives Nothing here, which compares equal to
                         ' "" and so hides the field in Detail view.
-                        Case ViewAllBase.enumViewMode.Detail : Return Not (TransferedFrom_ActivityDsc = "")
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode : Return Not (TransferedFrom_ActivityDsc = "")
                         Case Else : Return True
                     End Select
             End Select
@@ -92,7 +92,7 @@ Partial Public Class BookingLineViewModel
                     Select Case ViewMode
                         ' Nothing means no applicant lookup or no area; either hides the field in
                         ' Detail view.
-                        Case ViewAllBase.enumViewMode.Detail : Return Not (TransferedFrom_Area Is Nothing)
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode : Return Not (TransferedFrom_Area Is Nothing)
                         Case Else : Return True
                     End Select
             End Select
@@ -121,7 +121,7 @@ Partial Public Class BookingLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case ViewAllBase.enumViewMode.Detail : Return Not (TransferedFrom_RequestedArea Is Nothing)
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode : Return Not (TransferedFrom_RequestedArea Is Nothing)
                         Case Else : Return True
                     End Select
             End Select
@@ -152,7 +152,7 @@ Partial Public Class BookingLineViewModel
                     Select Case ViewMode
                         ' In Visual Basic, Nothing = "" is True, so a missing VAT code lookup
                         ' counts as empty and the field is hidden in Detail view.
-                        Case ViewAllBase.enumViewMode.Detail : Return Not (VATCode_VATCodeDsc = "")
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode : Return Not (VATCode_VATCodeDsc = "")
                         Case Else : Return True
                     End Select
             End Select
@@ -191,7 +191,7 @@ Partial Public Class BookingLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
                         ' A zero rate is hidden in Detail view the same way as an empty value.
-                        Case ViewAllBase.enumViewMode.Detail : Return Not (VATCode_VATRate = 0)
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode : Return Not (VATCode_VATRate = 0)
                         Case Else : Return True
                     End Select
             End Select
@@ -220,7 +220,7 @@ Partial Public Class BookingLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case ViewAllBase.enumViewMode.Detail : Return Not (VATCode_VATCodeRef = "")
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode : Return Not (VATCode_VATCodeRef = "")
                         Case Else : Return True
                     End Select
             End Select

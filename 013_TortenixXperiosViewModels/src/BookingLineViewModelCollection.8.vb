@@ -47,7 +47,7 @@ Partial Public Class BookingLineViewModelCollection
         ' Notifications come after the assignment, so handlers read the new list. They are
         ' raised on failure too, so views clear their old entries.
         Me.RaisePropertyChanged(NameOf(Me.AvailableAcademicYearLK))
-        Me.RaisePropertyChanged(NameOf(Me.AcademicYear_DisplayName))
+        Me.RaisePropertyChanged("AcademicYear_DisplayName")
 
 
         Dim lARMethResult As ServerLKModelListReplyContext(Of LKActivityRateModel) = Await New ActivityRateProxy(Me.UseMaster, False).ActivityRateLookupAsync("")
@@ -61,7 +61,7 @@ Partial Public Class BookingLineViewModelCollection
             Me.ActivityRateLK = New List(Of LKActivityRateViewModel)
         End If
         Me.RaisePropertyChanged(NameOf(Me.AvailableActivityRateLK))
-        Me.RaisePropertyChanged(NameOf(Me.ActivityRate_DisplayName))
+        Me.RaisePropertyChanged("ActivityRate_DisplayName")
 
         Dim lBMethResult As ServerLKModelListReplyContext(Of LKBursaryModel) = Await New BursaryProxy(Me.UseMaster, False).BursaryLookupAsync("")
         Dim lBFilterList As New List(Of LKBursaryViewModel)
@@ -76,8 +76,8 @@ Partial Public Class BookingLineViewModelCollection
         Me.RaisePropertyChanged(NameOf(Me.AvailableBursaryLK))
         ' One bursary list backs two fields on a booking line, so both display names need
         ' refreshing.
-        Me.RaisePropertyChanged(NameOf(Me.Bursary1_DisplayName))
-        Me.RaisePropertyChanged(NameOf(Me.Bursary2_DisplayName))
+        Me.RaisePropertyChanged("Bursary1_DisplayName")
+        Me.RaisePropertyChanged("Bursary2_DisplayName")
 
 
         Dim lECMethResult As ServerLKModelListReplyContext(Of LKExamBoardCentreModel) = Await New ExamBoardCentreProxy(Me.UseMaster, False).ExamBoardCentreLookupAsync("")
@@ -91,7 +91,7 @@ Partial Public Class BookingLineViewModelCollection
             Me.ExamBoardCentreLK = New List(Of LKExamBoardCentreViewModel)
         End If
         Me.RaisePropertyChanged(NameOf(Me.AvailableExamBoardCentreLK))
-        Me.RaisePropertyChanged(NameOf(Me.ExamCentre_DisplayName))
+        Me.RaisePropertyChanged("ExamCentre_DisplayName")
 
         Dim lEGMethResult As ServerLKModelListReplyContext(Of LKExamBoardGradeModel) = Await New ExamBoardGradeProxy(Me.UseMaster, False).ExamBoardGradeLookupAsync("")
         Dim lEGFilterList As New List(Of LKExamBoardGradeViewModel)
@@ -104,7 +104,7 @@ Partial Public Class BookingLineViewModelCollection
             Me.ExamBoardGradeLK = New List(Of LKExamBoardGradeViewModel)
         End If
         Me.RaisePropertyChanged(NameOf(Me.AvailableExamBoardGradeLK))
-        Me.RaisePropertyChanged(NameOf(Me.ExamBoardGrade_DisplayName))
+        Me.RaisePropertyChanged("ExamBoardGrade_DisplayName")
 
         Dim lPFMethResult As ServerLKModelListReplyContext(Of LKTortenixFormModel) = Await New TortenixFormProxy(Me.UseMaster, False).TortenixFormLookupAsync("")
         Dim lPFFilterList As New List(Of LKTortenixFormViewModel)
@@ -119,7 +119,7 @@ Partial Public Class BookingLineViewModelCollection
         Me.RaisePropertyChanged(NameOf(Me.AvailableTortenixFormLK))
         ' The form list backs the additional information form field, which is why that display
         ' name is refreshed here.
-        Me.RaisePropertyChanged(NameOf(Me.AdditionalInformationForm_DisplayName))
+        Me.RaisePropertyChanged("AdditionalInformationForm_DisplayName")
 
         Dim lRGMethResult As ServerLKModelListReplyContext(Of LKResourceGroupModel) = Await New ResourceGroupProxy(Me.UseMaster, False).ResourceGroupLookupAsync("")
         Dim lRGFilterList As New List(Of LKResourceGroupViewModel)
@@ -132,7 +132,7 @@ Partial Public Class BookingLineViewModelCollection
             Me.ResourceGroupLK = New List(Of LKResourceGroupViewModel)
         End If
         Me.RaisePropertyChanged(NameOf(Me.AvailableResourceGroupLK))
-        Me.RaisePropertyChanged(NameOf(Me.ResourceGroup_DisplayName))
+        Me.RaisePropertyChanged("ResourceGroup_DisplayName")
 
         Dim lSTMethResult As ServerLKModelListReplyContext(Of LKServiceTypeModel) = Await New ServiceTypeProxy(Me.UseMaster, False).ServiceTypeLookupAsync("")
         Dim lSTFilterList As New List(Of LKServiceTypeViewModel)
@@ -145,7 +145,7 @@ Partial Public Class BookingLineViewModelCollection
             Me.ServiceTypeLK = New List(Of LKServiceTypeViewModel)
         End If
         Me.RaisePropertyChanged(NameOf(Me.AvailableServiceTypeLK))
-        Me.RaisePropertyChanged(NameOf(Me.ServiceType_DisplayName))
+        Me.RaisePropertyChanged("ServiceType_DisplayName")
 
         Dim lSMethResult As ServerLKModelListReplyContext(Of LKSubjectModel) = Await New SubjectProxy(Me.UseMaster, False).SubjectLookupAsync("")
         Dim lSFilterList As New List(Of LKSubjectViewModel)
@@ -158,7 +158,7 @@ Partial Public Class BookingLineViewModelCollection
             Me.SubjectLK = New List(Of LKSubjectViewModel)
         End If
         Me.RaisePropertyChanged(NameOf(Me.AvailableSubjectLK))
-        Me.RaisePropertyChanged(NameOf(Me.Subject_DisplayName))
+        Me.RaisePropertyChanged("Subject_DisplayName")
 
         Dim lVMethResult As ServerLKModelListReplyContext(Of LKVATCodeModel) = Await New VATCodeProxy(Me.UseMaster, False).VATCodeLookupAsync("")
         Dim lVFilterList As New List(Of LKVATCodeViewModel)
@@ -171,7 +171,7 @@ Partial Public Class BookingLineViewModelCollection
             Me.VATCodeLK = New List(Of LKVATCodeViewModel)
         End If
         Me.RaisePropertyChanged(NameOf(Me.AvailableVATCodeLK))
-        Me.RaisePropertyChanged(NameOf(Me.VATCode_DisplayName))
+        Me.RaisePropertyChanged("VATCode_DisplayName")
 
 ' Both the dependancy path and the full load reach this point. Setting the flag only here means a
 ' call that ended partway through a failed await leaves the flag unset.

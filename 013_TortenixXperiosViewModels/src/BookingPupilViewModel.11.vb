@@ -17,7 +17,7 @@ Partial Public Class BookingPupilViewModel
     ''' <summary>
     ''' Contact Notes
     ''' </summary>
-    <VSEditor(nameof(tblContact), "Notes", MaxLength:=10000)>
+    <VSEditor("tblContact", "Notes", MaxLength:=10000)>
     Public ReadOnly Property Contact2ID_Notes As String
         Get
             ' The designer has no loaded contact. Every value property in this class therefore
@@ -79,7 +79,7 @@ Partial Public Class BookingPupilViewModel
     ''' <summary>
     ''' ZendevioContactID
     ''' </summary>
-    <VSEditor(nameof(tblContact), "ZendevioContactID")>
+    <VSEditor("tblContact", "ZendevioContactID")>
     Public ReadOnly Property Contact2ID_ZendevioContactID As Guid?
         Get
             If Bootstrapper.IsDesignMode Then
@@ -130,7 +130,7 @@ Partial Public Class BookingPupilViewModel
     ''' <summary>
     ''' BusinessType
     ''' </summary>
-    <VSEditor(nameof(tblContact), "BusinessType")>
+    <VSEditor("tblContact", "BusinessType")>
     Public ReadOnly Property Contact2ID_BusinessType As Guid?
         Get
             If Bootstrapper.IsDesignMode Then
@@ -178,7 +178,7 @@ Partial Public Class BookingPupilViewModel
     ''' <summary>
     ''' Longitude
     ''' </summary>
-    <VSEditor(nameof(tblContact), "Longitude")>
+    <VSEditor("tblContact", "Longitude")>
     Public ReadOnly Property Contact2ID_Longitude As Single
         Get
             If Bootstrapper.IsDesignMode Then
@@ -249,7 +249,7 @@ Partial Public Class BookingPupilViewModel
     ''' <summary>
     ''' Latitude
     ''' </summary>
-    <VSEditor(nameof(tblContact), "Latitude")>
+    <VSEditor("tblContact", "Latitude")>
     Public ReadOnly Property Contact2ID_Latitude As Single
         Get
             If Bootstrapper.IsDesignMode Then
@@ -316,7 +316,7 @@ Partial Public Class BookingPupilViewModel
     ''' <summary>
     ''' BlockAllCommunication
     ''' </summary>
-    <VSEditor(nameof(tblContact), "BlockAllCommunication")>
+    <VSEditor("tblContact", "BlockAllCommunication")>
     Public ReadOnly Property Contact2ID_BlockAllCommunication As Boolean
         Get
             If Bootstrapper.IsDesignMode Then
@@ -372,7 +372,7 @@ Partial Public Class BookingPupilViewModel
     ''' <summary>
     ''' Contact Tags
     ''' </summary>
-    <VSEditor(nameof(tblContact), "Tags", MaxLength:=4000)>
+    <VSEditor("tblContact", "Tags", MaxLength:=4000)>
     Public ReadOnly Property Contact2ID_Tags As String
         Get
             If Bootstrapper.IsDesignMode Then
@@ -466,7 +466,7 @@ Partial Public Class BookingPupilViewModel
     ''' <summary>
     ''' Anonymised Date
     ''' </summary>
-    <VSEditor(nameof(tblContact), "AnonymisedDate")>
+    <VSEditor("tblContact", "AnonymisedDate")>
     Public ReadOnly Property Contact2ID_AnonymisedDate As Date?
         Get
             If Bootstrapper.IsDesignMode Then
@@ -1040,7 +1040,7 @@ Partial Public Class BookingPupilViewModel
     ''' <summary>
     ''' CustomerNo
     ''' </summary>
-    <VSEditor("", NameOf(tblContact.CustomerNo))>
+    <VSEditor("", "CustomerNo")>
     Public ReadOnly Property Contact2ID_CustomerNo As Integer
         Get
             If Bootstrapper.IsDesignMode Then
@@ -1087,7 +1087,7 @@ Partial Public Class BookingPupilViewModel
 #End Region
 
 #Region "SourceProperty - Contact2ID.SchoolArea (SchoolArea)"
-    <VSEditor(nameof(tblSchool), "SchoolArea")>
+    <VSEditor("tblSchool", "SchoolArea")>
     Public ReadOnly Property Contact2ID_SchoolArea As Guid?
         Get
             If Bootstrapper.IsDesignMode Then
@@ -1134,7 +1134,7 @@ Partial Public Class BookingPupilViewModel
 #End Region
 
 #Region "SourceProperty - Contact2ID.CentreArea (CentreArea)"
-    <VSEditor(nameof(tblSchool), "CentreArea")>
+    <VSEditor("tblSchool", "CentreArea")>
     Public ReadOnly Property Contact2ID_CentreArea As Guid?
         Get
             If Bootstrapper.IsDesignMode Then

@@ -72,7 +72,7 @@ Partial Public Class BookingPupilViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' In list view an empty field is hidden; every other view mode always shows
                     ' it.
-                    If Me.ViewMode = UI.ViewModes.List Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.List Then
                         ' VB's "=" on strings treats Nothing as equal to "", so a null title is
                         ' hidden in list view the same way an empty one is.
                         If Me.Contact2Title = "" Then
@@ -197,7 +197,7 @@ Partial Public Class BookingPupilViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = UI.ViewModes.List Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.List Then
                         If Me.ContactShareInfoQuestionDate.HasValue = False Then
                             Return False
                         Else
@@ -265,7 +265,7 @@ Partial Public Class BookingPupilViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = UI.ViewModes.List Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.List Then
                         ' The Nothing-equals-"" rule applies here too, so null needs and empty
                         ' needs are both hidden in list view.
                         If Me.DietaryNeeds = "" Then
@@ -359,7 +359,7 @@ Partial Public Class BookingPupilViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = UI.ViewModes.List Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.List Then
                         ' An unset reference hides the field in list view; other view modes show
                         ' it regardless.
                         If Me.Disability1.HasValue = False Then
@@ -449,7 +449,7 @@ Partial Public Class BookingPupilViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = UI.ViewModes.List Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.List Then
                         If Me.Disability2.HasValue = False Then
                             Return False
                         Else
@@ -537,7 +537,7 @@ Partial Public Class BookingPupilViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = UI.ViewModes.List Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.List Then
                         If Me.Disability3.HasValue = False Then
                             Return False
                         Else
@@ -625,7 +625,7 @@ Partial Public Class BookingPupilViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = UI.ViewModes.List Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.List Then
                         If Me.Disability4.HasValue = False Then
                             Return False
                         Else
@@ -713,7 +713,7 @@ Partial Public Class BookingPupilViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = UI.ViewModes.List Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.List Then
                         If Me.Disability5.HasValue = False Then
                             Return False
                         Else
@@ -801,7 +801,7 @@ Partial Public Class BookingPupilViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = UI.ViewModes.List Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.List Then
                         If Me.Disability6.HasValue = False Then
                             Return False
                         Else

@@ -208,7 +208,7 @@ Public Class BusinessTypeViewModel
 
 	Public ReadOnly Property BusinessTypeCategory_School_Visible As Boolean
 		Get
-			Select Case UserCodeCheckVisibility(NameOf(BusinessTypeCategory_School))
+			Select Case UserCodeCheckVisibility("BusinessTypeCategory_School")
 				Case TortenixCoreEnums.CheckVisibilityEnum.Hide
 					Return False
 				Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -223,7 +223,7 @@ Public Class BusinessTypeViewModel
 	End Property
 	Public ReadOnly Property BusinessTypeCategory_Charity_Visible As Boolean
 		Get
-			Select Case UserCodeCheckVisibility(NameOf(BusinessTypeCategory_Charity))
+			Select Case UserCodeCheckVisibility("BusinessTypeCategory_Charity")
 				Case TortenixCoreEnums.CheckVisibilityEnum.Hide
 					Return False
 				Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -238,7 +238,7 @@ Public Class BusinessTypeViewModel
 	End Property
 	Public ReadOnly Property BusinessTypeCategory_Business_Visible As Boolean
 		Get
-			Select Case UserCodeCheckVisibility(NameOf(BusinessTypeCategory_Business))
+			Select Case UserCodeCheckVisibility("BusinessTypeCategory_Business")
 				Case TortenixCoreEnums.CheckVisibilityEnum.Hide
 					Return False
 				Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -253,7 +253,7 @@ Public Class BusinessTypeViewModel
 	End Property
 	Public ReadOnly Property BusinessTypeCategory_College_Visible As Boolean
 		Get
-			Select Case UserCodeCheckVisibility(NameOf(BusinessTypeCategory_College))
+			Select Case UserCodeCheckVisibility("BusinessTypeCategory_College")
 				Case TortenixCoreEnums.CheckVisibilityEnum.Hide
 					Return False
 				Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -268,7 +268,7 @@ Public Class BusinessTypeViewModel
 	End Property
 	Public ReadOnly Property BusinessTypeCategory_Conservatoire_Visible As Boolean
 		Get
-			Select Case UserCodeCheckVisibility(NameOf(BusinessTypeCategory_Conservatoire))
+			Select Case UserCodeCheckVisibility("BusinessTypeCategory_Conservatoire")
 				Case TortenixCoreEnums.CheckVisibilityEnum.Hide
 					Return False
 				Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -283,7 +283,7 @@ Public Class BusinessTypeViewModel
 	End Property
 	Public ReadOnly Property BusinessTypeCategory_Choir_Visible As Boolean
 		Get
-			Select Case UserCodeCheckVisibility(NameOf(BusinessTypeCategory_Choir))
+			Select Case UserCodeCheckVisibility("BusinessTypeCategory_Choir")
 				Case TortenixCoreEnums.CheckVisibilityEnum.Hide
 					Return False
 				Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -298,7 +298,7 @@ Public Class BusinessTypeViewModel
 	End Property
 	Public ReadOnly Property BusinessTypeCategory_Club_Visible As Boolean
 		Get
-			Select Case UserCodeCheckVisibility(NameOf(BusinessTypeCategory_Club))
+			Select Case UserCodeCheckVisibility("BusinessTypeCategory_Club")
 				Case TortenixCoreEnums.CheckVisibilityEnum.Hide
 					Return False
 				Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -313,7 +313,7 @@ Public Class BusinessTypeViewModel
 	End Property
 	Public ReadOnly Property BusinessTypeCategory_Group_Visible As Boolean
 		Get
-			Select Case UserCodeCheckVisibility(NameOf(BusinessTypeCategory_Group))
+			Select Case UserCodeCheckVisibility("BusinessTypeCategory_Group")
 				Case TortenixCoreEnums.CheckVisibilityEnum.Hide
 					Return False
 				Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -328,7 +328,7 @@ Public Class BusinessTypeViewModel
 	End Property
 	Public ReadOnly Property BusinessTypeCategory_Orchestra_Visible As Boolean
 		Get
-			Select Case UserCodeCheckVisibility(NameOf(BusinessTypeCategory_Orchestra))
+			Select Case UserCodeCheckVisibility("BusinessTypeCategory_Orchestra")
 				Case TortenixCoreEnums.CheckVisibilityEnum.Hide
 					Return False
 				Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -681,8 +681,8 @@ Public Class BusinessTypeViewModel
 					' The local lookup list is updated only when the display container
 					' currently holds a business type lookup collection; otherwise LKVC stays
 					' Nothing and only the server sync copy is written.
-					If TypeOf ConsoleViewModel.DisplayContainerViewModel.LKViewModelCollection Is LKBusinessTypeViewModelCollection Then
-						LKVC = CType(ConsoleViewModel.DisplayContainerViewModel.LKViewModelCollection, LKBusinessTypeViewModelCollection)
+					If TypeOf XperiosViewModel.ConsoleViewModel.DisplayContainerViewModel.LKViewModelCollection Is LKBusinessTypeViewModelCollection Then
+						LKVC = CType(XperiosViewModel.ConsoleViewModel.DisplayContainerViewModel.LKViewModelCollection, LKBusinessTypeViewModelCollection)
 					End If
 					' Update the LK Database on the server
 					Await Me.UpdateLKDataAsync(proxy, LKVC)
@@ -747,7 +747,7 @@ Public Class BusinessTypeViewModel
 						Else
 
 							If LKBusinessTypeViewModelCollection IsNot Nothing AndAlso LKBusinessTypeViewModelCollection.VMLK IsNot Nothing Then
-								Dim VMLKmdl = LKBusinessTypeViewModelCollection.VMLK.Where(Function(x) x.BusinessType = Me.BusinessType).FirstOrDefault
+								Dim VMLKmdl = LKBusinessTypeViewModelCollection.VMLK.Where(Function(x) x.ID = Me.BusinessType).FirstOrDefault
 								If VMLKmdl IsNot Nothing Then
 									VMLKmdl.LKBusinessTypeModel = mdl
 								End If
@@ -767,7 +767,7 @@ Public Class BusinessTypeViewModel
 			Dim vmlk As LKBusinessTypeViewModel = Nothing
 
 			If LKBusinessTypeViewModelCollection IsNot Nothing Then
-				vmlk = LKBusinessTypeViewModelCollection.VMLK.Where(Function(x) x.BusinessType = Me.BusinessType).FirstOrDefault
+				vmlk = LKBusinessTypeViewModelCollection.VMLK.Where(Function(x) x.ID = Me.BusinessType).FirstOrDefault
 				Dim LK = vmlk.LKBusinessTypeModel
 
 				LKBusinessTypeViewModelCollection.VMLK.Remove(vmlk)

@@ -97,7 +97,7 @@ Partial Public Class CentreViewModel
                         If LKCentreViewModelCollection IsNot Nothing AndAlso LKCentreViewModelCollection.VMLK IsNot Nothing Then
                             'Update the Model in the existing view model
                             Dim LKCentreViewModel = (From VMItem In LKCentreViewModelCollection.VMLK
-                                                     Where VMItem.CentreID = CentreID
+                                                     Where VMItem.ID = CentreID
                                                     ).FirstOrDefault
                             ' If no entry has this CentreID, nothing in the list changes.
                             If LKCentreViewModel IsNot Nothing Then
@@ -116,7 +116,7 @@ Partial Public Class CentreViewModel
             'Locate in the master LK list, not the filtered one.
             If LKCentreViewModelCollection IsNot Nothing Then
                 VMDelete = (From VMItem In LKCentreViewModelCollection.VMLK
-                            Where VMItem.CentreID = CentreID).FirstOrDefault
+                            Where VMItem.ID = CentreID).FirstOrDefault
 
                 Dim LKCentre = VMDelete.LKCentreModel
                 LKCentreViewModelCollection.VMLK.Remove(VMDelete)

@@ -31,7 +31,7 @@ Partial Public Class CentreViewModel
                 AreaLK = New List(Of LKAreaViewModel)
             End If
             RaisePropertyChanged(NameOf(AvailableAreaLK))
-            RaisePropertyChanged(NameOf(Area_DisplayName))
+            RaisePropertyChanged("Area_DisplayName")
 
             'Prospectus
             Dim prospectusReply = Await New ProspectusProxy(UseMaster, False).ProspectusLookupAsync("") _
@@ -46,7 +46,7 @@ Partial Public Class CentreViewModel
                 ProspectusLK = New List(Of LKProspectusViewModel)
             End If
             RaisePropertyChanged(NameOf(AvailableProspectusLK))
-            RaisePropertyChanged(NameOf(Prospectus_DisplayName))
+            RaisePropertyChanged("Prospectus_DisplayName")
 
             'Manager
             Dim teacherReply = Await New TeacherProxy(UseMaster, False).TeacherLookupAsync("") _
@@ -61,7 +61,7 @@ Partial Public Class CentreViewModel
                 TeacherLK = New List(Of LKTeacherViewModel)
             End If
             RaisePropertyChanged(NameOf(AvailableTeacherLK))
-            RaisePropertyChanged(NameOf(Manager_DisplayName))
+            RaisePropertyChanged("Manager_DisplayName")
         End If
 
         ' Runs on every call, including when lookups were already loaded.

@@ -25,6 +25,18 @@ Partial Public Class CentreViewModel
         Return Reply
     End Function
 
+    ''' <summary>
+    ''' The centre card's tabs, in the order TabIndexChangedAsync handles them; the detail tab
+    ''' comes first.
+    ''' </summary>
+    Public Enum CentreTabsEnum As Integer
+        Detail = 0
+        PupilActivities
+        Diary
+        Prospectus
+        NonTeachTime
+    End Enum
+
     Public Overrides Async Function TabIndexChangedAsync(NewTabIndex As Integer) As Task
 
         Select Case NewTabIndex

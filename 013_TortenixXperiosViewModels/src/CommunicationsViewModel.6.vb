@@ -164,7 +164,7 @@ Partial Public Class CommunicationsViewModel
                 Dim JourRes = Await azureblobproxy.SaveFileAsync(DataEnums.AzureStoreAccountEnum.Customer, XperiosViewModel.CurrentCustomerModel.CustomerNo, "Attachments", sFullFileName, nattachment.NewAttachmentFullFileName, Nothing)
 
                 If JourRes.Success = False Then
-                    DisplayErrorMessage(XperiosLanguage.GetLanguageString(NameOf(SendMail), "Send Mail"), JourRes.ErrorContext.Message)
+                    DisplayErrorMessage(XperiosLanguage.GetLanguageString("SendMail", "Send Mail"), JourRes.ErrorContext.Message)
                 End If
 
             Next

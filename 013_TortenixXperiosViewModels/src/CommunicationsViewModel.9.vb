@@ -13,6 +13,9 @@ Partial Public Class CommunicationsViewModel
     Public Enum RecipientModeEnum
         Normal = 0
         List = 1
+        ' The pupil activity list's SMS names: one recipient, or the selected list.
+        IndividualSMS = Normal
+        GroupSMS = List
     End Enum
 
 End Class

@@ -850,4 +850,61 @@ Partial Public Class ConfigurationViewModel
 
 #End Region
 
+#Region " * Module selection "
+
+    ''' <summary>
+    ''' Builds the configuration's Modules bit set from the module check boxes (the bits that
+    ''' Modules_Formatted names).
+    ''' </summary>
+    Private Sub SetModules()
+        Dim NewModules As Integer = 0
+        If TuitionIsSelected Then NewModules = NewModules Or 1
+        If ResourceIsSelected Then NewModules = NewModules Or 2
+        If GroupIsSelected Then NewModules = NewModules Or 4
+        If ExamsIsSelected Then NewModules = NewModules Or 8
+        If AuditionIsSelected Then NewModules = NewModules Or 16
+        If EventsIsSelected Then NewModules = NewModules Or 32
+        If RapportIsSelected Then NewModules = NewModules Or 64
+        If AppraiseIsSelected Then NewModules = NewModules Or 128
+        If StudiesIsSelected Then NewModules = NewModules Or 256
+        If VisionIsSelected Then NewModules = NewModules Or 512
+        If ConsultationsIsSelected Then NewModules = NewModules Or 1024
+        If RoomHireIsSelected Then NewModules = NewModules Or 2048
+        If TimeManagerIsSelected Then NewModules = NewModules Or 4096
+        Modules = NewModules
+    End Sub
+
+    ''' <summary>
+    ''' Sets the module check boxes from the configuration's Modules bit set, without marking
+    ''' the record modified.
+    ''' </summary>
+    Private Sub GetModules()
+        m_TuitionIsSelected = (Modules And 1) <> 0
+        m_ResourceIsSelected = (Modules And 2) <> 0
+        m_GroupIsSelected = (Modules And 4) <> 0
+        m_ExamsIsSelected = (Modules And 8) <> 0
+        m_AuditionIsSelected = (Modules And 16) <> 0
+        m_EventsIsSelected = (Modules And 32) <> 0
+        m_RapportIsSelected = (Modules And 64) <> 0
+        m_AppraiseIsSelected = (Modules And 128) <> 0
+        m_StudiesIsSelected = (Modules And 256) <> 0
+        m_VisionIsSelected = (Modules And 512) <> 0
+        m_ConsultationsIsSelected = (Modules And 1024) <> 0
+        m_RoomHireIsSelected = (Modules And 2048) <> 0
+        m_TimeManagerIsSelected = (Modules And 4096) <> 0
+        For Each Name In {"Tuition", "Resource", "Group", "Exams", "Audition", "Events", "Rapport", "Appraise", "Studies", "Vision", "Consultations", "RoomHire", "TimeManager"}
+            RaisePropertyChanged(Name & "IsSelected")
+            RaisePropertyChanged(Name & "Required_Label")
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' A selected module shows the Required label beside it; an unselected one shows nothing.
+    ''' </summary>
+    Private Function ResolveRequiredLabel(IsSelected As Boolean) As String
+        Return If(IsSelected, Required_Label, "")
+    End Function
+
+#End Region
+
 End Class

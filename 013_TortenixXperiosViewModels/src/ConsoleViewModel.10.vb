@@ -25,6 +25,17 @@ Partial Public Class ConsoleViewModel
         KnowledgeBase
     End Enum
 
+    ''' <summary>
+    ''' The contact categories that ContactProxy.GetContactStatsAsync counts, keyed by their flag.
+    ''' </summary>
+    Public Enum DatabaseEnums
+        ContactStatisticDebtor = XperiosEnums.ContactCategoryEnum.Debtor
+        ContactStatisticSchool = XperiosEnums.ContactCategoryEnum.School
+        ContactStatisticStaff = XperiosEnums.ContactCategoryEnum.Teacher
+        ContactStatisticBooker = XperiosEnums.ContactCategoryEnum.Booker
+        ContactStatisticPupil = XperiosEnums.ContactCategoryEnum.Pupil
+    End Enum
+
 #End Region
 
 End Class

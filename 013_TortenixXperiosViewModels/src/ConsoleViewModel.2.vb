@@ -75,7 +75,7 @@ Partial Public Class ConsoleViewModel
 
                 ' The lookup items load on a thread-pool thread without being awaited, after the
                 ' panel is set. Exceptions thrown there do not reach the Catch below.
-                System.Threading.Tasks.Task.Run(AddressOf ViewModelCollection.PopulateLookupItemsAsync)
+                System.Threading.Tasks.Task.Run(AddressOf ViewModelCollection.InitialLoadLookupItemsAsync)
                 ' The list-mode check at the top of this method depends on this value.
                 DisplayMode = ConsoleViewDisplayModeEnum.UtilityListDisplay
                 ' This cast throws if the collection does not implement IHelpPopup. By then the
@@ -216,7 +216,7 @@ Partial Public Class ConsoleViewModel
 
             ' InitialiseList runs on a thread-pool thread only after InitialiseViewModel has
             ' completed on this thread.
-            System.Threading.Tasks.Task.Run(AddressOf DashboardViewModel.InitialiseList)
+            System.Threading.Tasks.Task.Run(Function() DashboardViewModel.InitialiseList(SelectedMenuItem.ItemParam))
         Catch ex As Exception
             DisplayErrorMessage(LoadView_Label, ViewFor_Label & " " & SelectedMenuItem.ItemKey & " " & NotImplementedError_Label & " - " & ex.Message, True)
         End Try
@@ -255,7 +255,7 @@ Partial Public Class ConsoleViewModel
             ' cast throws if the view model does not implement IUpdateableViewModel, and the Catch
             ' below reports it.
             CType(UtilityViewModel, IUpdateableViewModel).StartScreenUpdate("Loading...", 0)
-            System.Threading.Tasks.Task.Run(AddressOf UtilityViewModel.InitialiseList)
+            System.Threading.Tasks.Task.Run(Function() UtilityViewModel.InitialiseList(SelectedMenuItem.ItemParam))
         Catch ex As Exception
             DisplayErrorMessage(LoadView_Label, ViewFor_Label & " " & SelectedMenuItem.ItemKey & " " & NotImplementedError_Label & " - " & ex.Message, True)
         End Try

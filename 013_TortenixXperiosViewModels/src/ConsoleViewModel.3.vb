@@ -46,12 +46,12 @@ Partial Public Class ConsoleViewModel
             If Bootstrapper.RunBackgroundThreads = True Then
                 ' Not awaited, so initialisation returns while the sync loop keeps running on its
                 ' own.
-                Task.Run(AddressOf Me.DatabaseSyncLoop)
+                Task.Run(AddressOf Me.FireOffLocalDatabaseSyncTaskAsync)
             End If
 
 
             'Run post database initialisation actions (e.g. Check database version etc)
-            If DataProxy.LocalDatabase.IsNewDatabase = False Then
+            If LocalDatabase.IsNewDatabase = False Then
                 ' A new database skips these checks here; they run from
                 ' InitialTableSyncCompleteAsync once the first table sync has filled it.
                 Response = Await RunPostLocalDatabaseOpenFunctionsAsync()

@@ -33,15 +33,15 @@ Partial Public Class ConsoleViewModel
 
             ' Cancellation is checked once per polling pass. A cancel during Task.Delay throws
             ' instead of reaching this return.
-            If cts.Token.IsCancellationRequested Then
+            If _cts.Token.IsCancellationRequested Then
                 Return New ServerReplyContext
             End If
 
             ' A new database polls every 60 seconds and an existing one every 5 seconds.
             If LocalDatabase.IsNewDatabase = True Then
-                Await Task.Delay(60000, cts.Token)
+                Await Task.Delay(60000, _cts.Token)
             Else
-                Await Task.Delay(5000, cts.Token)
+                Await Task.Delay(5000, _cts.Token)
             End If
 
         End While

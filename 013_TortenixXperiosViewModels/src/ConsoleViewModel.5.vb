@@ -113,12 +113,14 @@ Partial Public Class ConsoleViewModel
             Return New ServerReplyContext()
         Catch ex As Exception
             ' Exceptions are returned as a failed reply instead of being thrown to the caller.
-            Return ex.ToServerReplyContext()
+            Dim Reply As New ServerReplyContext
+            Reply.SetError("Get Next Advert", ex, "GetNextAdvertAsync")
+            Return Reply
         End Try
     End Function
 
     Private Async Function DownloadWelcomeImagesAsync(DirInfo As IO.DirectoryInfo) As Task
-        Dim objAzureBlobManagerProxy As New DataProxy.AzureBlobManagerProxy()
+        Dim objAzureBlobManagerProxy As New AzureBlobManagerProxy()
         Dim ServerReply As ServerObjectListReplyContext(Of String) = Await objAzureBlobManagerProxy.ListTortenixContainerAsync(DataEnums.AzureStoreAccountEnum.QuickLaunchStore, "xperios", "WelcomeImages")
 
         ' If the listing fails, the error is logged and nothing is downloaded.

@@ -170,7 +170,7 @@ Partial Public Class ConsoleViewModel
                         ' ends only when its flag clears, and CurrentProcess tells the user
                         ' what is being waited on.
                         DatabaseManagerViewModel.AbortWorkerProcesses = True
-                        Do While DataProxy.LocalDatabase.SyncInProgress = True
+                        Do While LocalDatabase.SyncInProgress = True
                             XperiosViewModel.ConsoleViewModel.CurrentProcess = "Waiting for Sync to Complete"
                             Await Task.Delay(500)
                         Loop
@@ -194,7 +194,7 @@ Partial Public Class ConsoleViewModel
                         ShowMenuItems = False
 
                         ' Only the flag is set here. No resync is started from this method.
-                        DataProxy.LocalDatabase.ForceResync = True
+                        LocalDatabase.ForceResync = True
                         PopupMenuOpen = False
 
                     ' These options are only closed here. No other state changes in this

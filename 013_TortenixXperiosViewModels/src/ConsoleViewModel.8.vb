@@ -181,7 +181,7 @@ Partial Public Class ConsoleViewModel
                         .ItemModel = Reply.ModelList(0)
                     }
 
-                    Using AzureManager As New DataProxy.AzureBlobManagerProxy
+                    Using AzureManager As New AzureBlobManagerProxy
                         ' The blob name is the release note value lowercased, so it only
                         ' matches blobs stored under lowercase names.
                         Dim ReplyText = Await AzureManager.ReadByteArrayAsync(Core.DataEnums.AzureStoreAccountEnum.Marketing, 100001, "ReleaseNotes", ReleaseNote_SelectLatestViewModel.ReleaseNote.ToString.ToLower)

@@ -829,10 +829,10 @@ Partial Public Class ConsoleViewModel
 			Next
 			Task.Run(Async Function()
 						 Try
-
+							 Await DownloadWelcomeImagesAsync(dir)
 
 						 Catch ex As Exception
-							 LogError(ex)
+							 LogError(ex, "GetNextWelcomeImage", "")
 						 End Try
 
 
@@ -988,9 +988,9 @@ Partial Public Class ConsoleViewModel
 				' EmbeddedInConsole is set late-bound, so the concrete type needs a public member
 				' of that name. Otherwise a MissingMemberException goes to the Catch.
 				CObj(LKVM).EmbeddedInConsole = True
+				CObj(LKVM).DisplayContainerViewModel = DisplayContainerViewModel
 
 				LKVM.MenuItem = SelectedMenuItem
-				LKVM.DisplayContainerViewModel = DisplayContainerViewModel
 
 				DisplayContainerViewModel.TaskViewModelCollection = Nothing
 
@@ -1081,5 +1081,232 @@ Partial Public Class ConsoleViewModel
 			DisplayErrorMessage(LoadView_Label, ViewFor_Label & " " & SelectedMenuItem.ItemKey & " " & NotImplementedError_Label & " - " & ex.Message, True)
 		End Try
 	End Sub
+
+	Private _cts As CancellationTokenSource
+
+	''' <summary>
+	''' Gets the Database Manager Viewmodel
+	''' </summary>
+	Public ReadOnly Property DatabaseManagerViewModel As DatabaseManagerViewModel
+		Get
+			Return XperiosViewModel.DatabaseManagerViewModel
+		End Get
+	End Property
+
+	Private m_PopupMenuOpen As Boolean
+	''' <summary>
+	''' Gets or sets the Popup menu open flag
+	''' </summary>
+	Public Property PopupMenuOpen As Boolean
+		Get
+			Return m_PopupMenuOpen
+		End Get
+		Set
+			If ChangePropertyValue(m_PopupMenuOpen, Value) Then
+				RaisePropertyChanged(NameOf(PopupMenuOpen))
+			End If
+		End Set
+	End Property
+
+	Private m_DashboardMode As DashboardModeEnum = DashboardModeEnum.Home
+	''' <summary>
+	''' What the home area shows: the welcome page, release notes, dashboards, the get started
+	''' library or the knowledge base.
+	''' </summary>
+	Public Property DashboardMode As DashboardModeEnum
+		Get
+			Return m_DashboardMode
+		End Get
+		Set
+			If ChangePropertyValue(m_DashboardMode, Value) Then
+				RaisePropertyChanged(NameOf(DashboardMode))
+			End If
+		End Set
+	End Property
+
+	Private m_ReleaseNote_SelectLatestViewModel As ReleaseNote_SelectLatestViewModel
+	Public Property ReleaseNote_SelectLatestViewModel As ReleaseNote_SelectLatestViewModel
+		Get
+			Return m_ReleaseNote_SelectLatestViewModel
+		End Get
+		Set
+			If ChangePropertyValue(m_ReleaseNote_SelectLatestViewModel, Value) Then
+				RaisePropertyChanged(NameOf(ReleaseNote_SelectLatestViewModel))
+			End If
+		End Set
+	End Property
+
+	Private m_LibraryGetStartedViewModel As LibraryViewModel
+	Public Property LibraryGetStartedViewModel As LibraryViewModel
+		Get
+			Return m_LibraryGetStartedViewModel
+		End Get
+		Set
+			If ChangePropertyValue(m_LibraryGetStartedViewModel, Value) Then
+				RaisePropertyChanged(NameOf(LibraryGetStartedViewModel))
+			End If
+		End Set
+	End Property
+
+	''' <summary>
+	''' When the advert list was last read from the server; Nothing until the first read.
+	''' </summary>
+	Private AdvertsLoaded As Date
+
+	Private m_FilterAreaDsc As String = ""
+	''' <summary>
+	''' Status bar text naming the area the lists are filtered by; empty when no area filter applies.
+	''' </summary>
+	Public Property FilterAreaDsc As String
+		Get
+			Return m_FilterAreaDsc
+		End Get
+		Set
+			If ChangePropertyValue(m_FilterAreaDsc, Value) Then
+				RaisePropertyChanged(NameOf(FilterAreaDsc))
+			End If
+		End Set
+	End Property
+
+	''' <summary>
+	''' The area filter option is offered only to a user who has an area.
+	''' </summary>
+	Public ReadOnly Property ApplyAreaFilter_Visible As Boolean
+		Get
+			Return XperiosViewModel.CurrentUserModel IsNot Nothing AndAlso XperiosViewModel.CurrentUserModel.Area.HasValue
+		End Get
+	End Property
+
+	Public ReadOnly Property DisplayLanguage As String
+		Get
+			If XperiosViewModel.ZendevioContactViewModel Is Nothing Then
+				Return ""
+			End If
+			Return XperiosViewModel.ZendevioContactViewModel.LanguageCode_Formatted
+		End Get
+	End Property
+
+	''' <summary>
+	''' Gets a Stream that represents the next welcome image
+	''' </summary>
+	Public ReadOnly Property ProductWelcomeImageStream As Stream
+		Get
+			Return GetNextWelcomeImage()
+		End Get
+	End Property
+
+	''' <summary>
+	''' Switch Database Menu Item is visible once the user has signed in
+	''' </summary>
+	Public ReadOnly Property SwitchDatabaseVisible As Boolean
+		Get
+			Return LoggedIn
+		End Get
+	End Property
+
+	''' <summary>
+	''' Shows the Login/Out Button
+	''' </summary>
+	Public ReadOnly Property LogInOutLabelVisible As Boolean
+		Get
+			Return True
+		End Get
+	End Property
+
+	''' <summary>
+	''' Resets the Data Cache Menu Item: needs an open database and a signed-in user.
+	''' </summary>
+	Public ReadOnly Property ResetDataCacheVisible As Boolean
+		Get
+			Return DatabaseIsOpen AndAlso LoggedIn
+		End Get
+	End Property
+
+	Public ReadOnly Property LoadView_Label As String
+		Get
+			Return XperiosLanguage.GetLanguageString("LoadView_Label", "Load View")
+		End Get
+	End Property
+
+	Public ReadOnly Property ViewFor_Label As String
+		Get
+			Return XperiosLanguage.GetLanguageString("ViewFor_Label", "View for")
+		End Get
+	End Property
+
+	Public ReadOnly Property NotImplementedError_Label As String
+		Get
+			Return XperiosLanguage.GetLanguageString("NotImplementedError_Label", "not implemented yet or cannot be displayed due to the error")
+		End Get
+	End Property
+
+	Public ReadOnly Property LoadLookup_Label As String
+		Get
+			Return XperiosLanguage.GetLanguageString("LoadLookup_Label", "Load Lookup")
+		End Get
+	End Property
+
+	Public ReadOnly Property LookUpView_Label As String
+		Get
+			Return XperiosLanguage.GetLanguageString("LookUpView_Label", "Lookup View for")
+		End Get
+	End Property
+
+	Public ReadOnly Property LoadLookupVM_Label As String
+		Get
+			Return XperiosLanguage.GetLanguageString("LoadLookupVM_Label", "Load Lookup View Model")
+		End Get
+	End Property
+
+	Public ReadOnly Property LookUpVM_Label As String
+		Get
+			Return XperiosLanguage.GetLanguageString("LookUpVM_Label", "Lookup View Model for")
+		End Get
+	End Property
+
+	''' <summary>
+	''' The Bootstrapper's shared settings (such as InShowIDsMode) are passed on to the console's bindings.
+	''' </summary>
+	Private Sub OnBootstrapperPropertyChanged(sender As Object, e As Tortenix.Core.BootstrapperPropertyChangedEventArgs)
+		RaisePropertyChanged(e.PropertyName)
+	End Sub
+
+	Private Async Sub MenuBarButtonPressed(Param As Object)
+		Await MenuBarButtonCommandExecuteAsync(Param)
+	End Sub
+
+	''' <summary>
+	''' Closing an assistant empties the container and returns the console to Home.
+	''' </summary>
+	Private Sub CloseClientAssistant()
+		ClientAssistantViewModel.IssueViewModelCollection.InView = False
+		DisplayContainerViewModel.Clear()
+		DisplayMode = ConsoleViewDisplayModeEnum.Home
+	End Sub
+
+	Private Sub CloseUserAssistant()
+		UserAssistantViewModel.IssueViewModelCollection.InView = False
+		DisplayContainerViewModel.Clear()
+		DisplayMode = ConsoleViewDisplayModeEnum.Home
+	End Sub
+
+	''' <summary>
+	''' Once a day (at the first pass after midnight) the local data cache is refreshed in full,
+	''' as the Reset Data Cache option does; ends when the console is cancelled.
+	''' </summary>
+	Private Async Function InitialiseEverydayDataCacheUpdateTaskAsync() As Task
+		Dim LastUpdate As Date = Date.Today
+		Try
+			Do While Not _cts.Token.IsCancellationRequested
+				Await Task.Delay(TimeSpan.FromMinutes(15), _cts.Token)
+				If Date.Today > LastUpdate Then
+					LastUpdate = Date.Today
+					LocalDatabase.ForceResync = True
+				End If
+			Loop
+		Catch ex As OperationCanceledException
+			'cancelled with the console
+		End Try
+	End Function
 
 End Class

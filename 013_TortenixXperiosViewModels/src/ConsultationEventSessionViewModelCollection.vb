@@ -177,7 +177,7 @@ Public Class ConsultationEventSessionViewModelCollection
                 Exit Function
             End If
 
-            Dim objConsultationEventSession As New ConsultationEventSessionViewModel(Me, True, LKConsultationEventSessionViewModel:=New LKConsultationEventSessionViewModel With {.LKConsultationEventSessionModel = objModelreply.Model})
+            Dim objConsultationEventSession As New ConsultationEventSessionViewModel(Me, True, Nothing, LKViewModel:=New LKConsultationEventSessionViewModel With {.LKConsultationEventSessionModel = objModelreply.Model})
             Await objConsultationEventSession.InitialiseDataloadAsync()
             objReply.ReplyObject = objConsultationEventSession
             Await SetCurrentListItemAsync(objConsultationEventSession)
@@ -198,7 +198,7 @@ Public Class ConsultationEventSessionViewModelCollection
                 Exit Function
             End If
             For Each objModel In objReply.ModelList
-                Dim objConsultationEventSession As New ConsultationEventSessionViewModel(Me, True, LKConsultationEventSessionViewModel:=New LKConsultationEventSessionViewModel With {.LKConsultationEventSessionModel = objModel})
+                Dim objConsultationEventSession As New ConsultationEventSessionViewModel(Me, True, Nothing, LKViewModel:=New LKConsultationEventSessionViewModel With {.LKConsultationEventSessionModel = objModel})
                 Await objConsultationEventSession.InitialiseDataloadAsync()
             Next
         End Using
@@ -225,7 +225,7 @@ Public Class ConsultationEventSessionViewModelCollection
                 If ClearList = False AndAlso VmList.Any(Function(x) x.ConsultationEventSession = objModel.ConsultationEventSession) = True Then
                     Continue For
                 End If
-                Dim objConsultationEventSession As New ConsultationEventSessionViewModel(Me, True, LKConsultationEventSessionViewModel:=New LKConsultationEventSessionViewModel With {.LKConsultationEventSessionModel = objModel})
+                Dim objConsultationEventSession As New ConsultationEventSessionViewModel(Me, True, Nothing, LKViewModel:=New LKConsultationEventSessionViewModel With {.LKConsultationEventSessionModel = objModel})
                 Await objConsultationEventSession.InitialiseDataloadAsync()
             Next
             Return New ServerReplyContext
@@ -250,7 +250,7 @@ Public Class ConsultationEventSessionViewModelCollection
                 If ClearList = False AndAlso VmList.Any(Function(x) x.ConsultationEventSession = objModel.ConsultationEventSession) = True Then
                     Continue For
                 End If
-                Dim objConsultationEventSession As New ConsultationEventSessionViewModel(Me, True, LKConsultationEventSessionViewModel:=New LKConsultationEventSessionViewModel With {.LKConsultationEventSessionModel = objModel})
+                Dim objConsultationEventSession As New ConsultationEventSessionViewModel(Me, True, Nothing, LKViewModel:=New LKConsultationEventSessionViewModel With {.LKConsultationEventSessionModel = objModel})
                 Await objConsultationEventSession.InitialiseDataloadAsync()
             Next
             Return New ServerReplyContext
@@ -269,7 +269,7 @@ Public Class ConsultationEventSessionViewModelCollection
         End If
 
         VmList.Clear()
-        Dim objConsultationEventSession As New ConsultationEventSessionViewModel(Me, True, ConsultationEventSessionModel:=objReply.Model)
+        Dim objConsultationEventSession As New ConsultationEventSessionViewModel(Me, True, ItemModel:=objReply.Model)
         Await objConsultationEventSession.InitialiseDataloadAsync()
 
         ' In dependency mode the parent supplies the lookups, so they are only loaded here
@@ -335,7 +335,7 @@ Public Class ConsultationEventSessionViewModelCollection
                 VmList.Clear()
             End If
             For Each objModel In ServerReply.ModelList
-                Dim objConsultationEventSession As New ConsultationEventSessionViewModel(Me, True, ConsultationEventSessionModel:=objModel)
+                Dim objConsultationEventSession As New ConsultationEventSessionViewModel(Me, True, ItemModel:=objModel)
                 Await objConsultationEventSession.InitialiseDataloadAsync()
             Next
             RaisePropertyChanged("VmList")
@@ -351,7 +351,7 @@ Public Class ConsultationEventSessionViewModelCollection
         For Each objModel In ItemList
             Dim objConsultationEventSession = (From x In VmList Where x.ConsultationEventSession = objModel.ConsultationEventSession).FirstOrDefault
             If objConsultationEventSession Is Nothing Then
-                objConsultationEventSession = New ConsultationEventSessionViewModel(Me, True, ConsultationEventSessionModel:=objModel)
+                objConsultationEventSession = New ConsultationEventSessionViewModel(Me, True, ItemModel:=objModel)
             Else
                 objConsultationEventSession.ItemModel = objModel
             End If

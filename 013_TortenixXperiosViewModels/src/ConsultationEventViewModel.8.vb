@@ -34,7 +34,7 @@ Partial Public Class ConsultationEventViewModel
         ' The Available property is announced rather than the list itself; this is the only
         ' section that also refreshes a display name.
         Me.RaisePropertyChanged(NameOf(AvailableAcademicYearLK))
-        Me.RaisePropertyChanged(NameOf(AcademicYear_DisplayName))
+        Me.RaisePropertyChanged("AcademicYear_DisplayName")
 #End Region
 
 #Region "Retrieve Auditions"

@@ -212,7 +212,7 @@ Public Class ConsultationEventBooking_UpdateReminderSentOnEventBookingViewModel
       Attached = Attach
       If Attach Then Me.ParentCollection.VmList.Add(Me)
     End If
-    ItemTypeDsc = NameOf(ConsultationEventBooking_UpdateReminderSentOnEventBookings)
+    ItemTypeDsc = "ConsultationEventBooking_UpdateReminderSentOnEventBookings"
     Call InitialiseViewModel()
     Call DefineMenuToolBar()
   End Sub

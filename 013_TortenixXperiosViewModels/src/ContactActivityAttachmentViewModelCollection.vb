@@ -130,7 +130,7 @@ Public Class ContactActivityAttachmentViewModelCollection
         ' fetch keeps the current entries.
         If ServerReply.Success AndAlso ServerReply.Model IsNot Nothing Then
             Me.VmList.Clear()
-            Await New ContactActivityAttachmentViewModel(ParentsVM:=Me, IncludeChildModels:=True, Model:=ServerReply.Model).InitialiseDataloadAsync
+            Await New ContactActivityAttachmentViewModel(ParentCollection:=Me, Attach:=True, ItemModel:=ServerReply.Model).InitialiseDataloadAsync
             ' Dependency collections skip lookup loading here.
             If Not Me.IsDependancyViewModel Then
                 Me.LookupsLoaded = Await Me.LoadLookupsAsync
@@ -144,7 +144,7 @@ Public Class ContactActivityAttachmentViewModelCollection
     Public Async Function GetListAsync(Offset As Integer, Take As Integer) As Task(Of ServerReplyContext)
         Dim ServerReply As ServerModelListReplyContext(Of ContactActivityAttachmentModel)
         Using Contex As New ContactActivityAttachmentProxy(UseMaster:=Me.UseMaster)
-            ServerReply = Await Contex.GetContactActivityAttachmentModelListAsync(IncludeArchive:=XperiosViewModel.IncludeArchive, Skip:=Offset, Take:=Take)
+            ServerReply = Await Contex.GetContactActivityAttachmentModelListAsync(IncludeArchive:=XperiosViewModel.IncludeArchive, Offset:=Offset, Take:=Take)
             ' Offset 0 replaces the list with the first page, and any later offset appends to it.
             Await Me.LoadListAsync(ServerReply:=ServerReply, ClearList:=(Offset = 0))
             Return ServerReply.ToServerReplyContext()
@@ -152,7 +152,7 @@ Public Class ContactActivityAttachmentViewModelCollection
     End Function
 
     Public Async Function GetItemsByContactActivityAsync(ContactActivity As Guid, Optional ClearList As Boolean = False) As Task(Of ServerModelListReplyContext(Of ContactActivityAttachmentModel))
-        Dim ServerReply As ServerModelListReplyContext(Of ContactActivityAttachmentModel) = Await (New ContactActivityAttachmentProxy(UseMaster:=Me.UseMaster)).GetContactActivityAttachmentModelListByContactActivityAsync(ContactActivityModel:=ContactActivity)
+        Dim ServerReply As ServerModelListReplyContext(Of ContactActivityAttachmentModel) = Await (New ContactActivityAttachmentProxy(UseMaster:=Me.UseMaster)).GetContactActivityAttachmentModelListByContactActivityAsync(ContactActivity:=ContactActivity)
         ' ClearList defaults to False here, so results are appended. There is no duplicate check,
         ' so calling this twice for the same activity adds the items twice.
         Await Me.LoadListAsync(ServerReply:=ServerReply, ClearList:=ClearList)
@@ -169,7 +169,7 @@ Public Class ContactActivityAttachmentViewModelCollection
                 Me.VmList.Clear()
             End If
             For Each Model In ServerReply.ModelList
-                Await (New ContactActivityAttachmentViewModel(ParentsVM:=Me, IncludeChildModels:=True, Model:=Model)).InitialiseDataloadAsync
+                Await (New ContactActivityAttachmentViewModel(ParentCollection:=Me, Attach:=True, ItemModel:=Model)).InitialiseDataloadAsync
             Next
             Me.RaisePropertyChanged("VmList")
             Me.RaisePropertyChanged("VmFilteredList")
@@ -182,7 +182,7 @@ Public Class ContactActivityAttachmentViewModelCollection
             ' a miss gets a new view model. Entries missing from ItemList stay in the list.
             Dim ListItemVM As ContactActivityAttachmentViewModel = Me.VmList.Where(Function(x) x.ContactActivityAttachment = Model.ContactActivityAttachment).FirstOrDefault
             If ListItemVM Is Nothing Then
-                ListItemVM = New ContactActivityAttachmentViewModel(ParentsVM:=Me, IncludeChildModels:=True, Model:=Model)
+                ListItemVM = New ContactActivityAttachmentViewModel(ParentCollection:=Me, Attach:=True, ItemModel:=Model)
             Else
                 ListItemVM.ItemModel = Model
             End If

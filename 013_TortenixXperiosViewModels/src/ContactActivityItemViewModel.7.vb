@@ -114,7 +114,7 @@ Partial Public Class ContactActivityItemViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case ListModifyViewModel.ModifyModeEnum.Create
+                        Case ModifyModeEnum.Create
                             ' In VB, Nothing = "" is True. A missing linked contact, which gives
                             ' Nothing, hides the field in Create mode just like an empty account
                             ' number does.
@@ -164,7 +164,7 @@ Partial Public Class ContactActivityItemViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case ListModifyViewModel.ModifyModeEnum.Create
+                        Case ModifyModeEnum.Create
                             ' Zero also stands for "no linked contact", because the getter returns
                             ' 0 then. A real customer number of 0 is hidden in Create mode too.
                             If Me.ContactID_CustomerNo = 0 Then Return False
@@ -215,7 +215,7 @@ Partial Public Class ContactActivityItemViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case ListModifyViewModel.ModifyModeEnum.Create
+                        Case ModifyModeEnum.Create
                             ' Nothing means either no linked contact or no area on it. Both hide
                             ' the field in Create mode, and it is shown in every other mode.
                             If Me.ContactID_SchoolArea Is Nothing Then Return False
@@ -264,7 +264,7 @@ Partial Public Class ContactActivityItemViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case ListModifyViewModel.ModifyModeEnum.Create
+                        Case ModifyModeEnum.Create
                             If Me.ContactID_CentreArea Is Nothing Then Return False
                         Case Else
                     End Select
@@ -311,7 +311,7 @@ Partial Public Class ContactActivityItemViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case ListModifyViewModel.ModifyModeEnum.Create
+                        Case ModifyModeEnum.Create
                             If Me.ContactID_TeacherArea Is Nothing Then Return False
                         Case Else
                     End Select
@@ -361,7 +361,7 @@ Partial Public Class ContactActivityItemViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case ListModifyViewModel.ModifyModeEnum.Create
+                        Case ModifyModeEnum.Create
                             If Me.ContactID_SchoolName = "" Then Return False
                         Case Else
                     End Select

@@ -813,7 +813,7 @@ Partial Public Class ContactActivityViewModel
         Get
             ' The key comes from NameOf(UserID_ContactCategory_None), so it changes if that member
             ' is renamed. The same applies to each option flag below.
-            Select Case UserCodeCheckVisibility(NameOf(UserID_ContactCategory_None))
+            Select Case UserCodeCheckVisibility("UserID_ContactCategory_None")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -829,7 +829,7 @@ Partial Public Class ContactActivityViewModel
 
     Public Overloads ReadOnly Property UserID_ContactCategory_User_Visible As Boolean
         Get
-            Select Case UserCodeCheckVisibility(NameOf(UserID_ContactCategory_User))
+            Select Case UserCodeCheckVisibility("UserID_ContactCategory_User")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -844,7 +844,7 @@ Partial Public Class ContactActivityViewModel
 
     Public Overloads ReadOnly Property UserID_ContactCategory_XperiosTeacher_Visible As Boolean
         Get
-            Select Case UserCodeCheckVisibility(NameOf(UserID_ContactCategory_XperiosTeacher))
+            Select Case UserCodeCheckVisibility("UserID_ContactCategory_XperiosTeacher")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -859,7 +859,7 @@ Partial Public Class ContactActivityViewModel
 
     Public Overloads ReadOnly Property UserID_ContactCategory_Prospect_Visible As Boolean
         Get
-            Select Case UserCodeCheckVisibility(NameOf(UserID_ContactCategory_Prospect))
+            Select Case UserCodeCheckVisibility("UserID_ContactCategory_Prospect")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -874,7 +874,7 @@ Partial Public Class ContactActivityViewModel
 
     Public Overloads ReadOnly Property UserID_ContactCategory_Centre_Visible As Boolean
         Get
-            Select Case UserCodeCheckVisibility(NameOf(UserID_ContactCategory_Centre))
+            Select Case UserCodeCheckVisibility("UserID_ContactCategory_Centre")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -889,7 +889,7 @@ Partial Public Class ContactActivityViewModel
 
     Public Overloads ReadOnly Property UserID_ContactCategory_Repairer_Visible As Boolean
         Get
-            Select Case UserCodeCheckVisibility(NameOf(UserID_ContactCategory_Repairer))
+            Select Case UserCodeCheckVisibility("UserID_ContactCategory_Repairer")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -904,7 +904,7 @@ Partial Public Class ContactActivityViewModel
 
     Public Overloads ReadOnly Property UserID_ContactCategory_Debtor_Visible As Boolean
         Get
-            Select Case UserCodeCheckVisibility(NameOf(UserID_ContactCategory_Debtor))
+            Select Case UserCodeCheckVisibility("UserID_ContactCategory_Debtor")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -919,7 +919,7 @@ Partial Public Class ContactActivityViewModel
 
     Public Overloads ReadOnly Property UserID_ContactCategory_ParentGuardian_Visible As Boolean
         Get
-            Select Case UserCodeCheckVisibility(NameOf(UserID_ContactCategory_ParentGuardian))
+            Select Case UserCodeCheckVisibility("UserID_ContactCategory_ParentGuardian")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -934,7 +934,7 @@ Partial Public Class ContactActivityViewModel
 
     Public Overloads ReadOnly Property UserID_ContactCategory_Teacher_Visible As Boolean
         Get
-            Select Case UserCodeCheckVisibility(NameOf(UserID_ContactCategory_Teacher))
+            Select Case UserCodeCheckVisibility("UserID_ContactCategory_Teacher")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show

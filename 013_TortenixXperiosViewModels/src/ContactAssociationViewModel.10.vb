@@ -18,7 +18,7 @@ Partial Public Class ContactAssociationViewModel
                 If Persona = Guid.Empty Then Persona = Nothing
             Case NameOf(IsPrimaryContact)
                 RaisePropertyChanged("ContactTypeColour")
-                If IsPrimaryContact AndAlso ParentCollection.ContactAssociationType = TortenixCoreEnums.ContactAssociationTypeEnum.Parent Then
+                If IsPrimaryContact AndAlso ParentCollection.ContactAssociationType = ContactAssociationViewModelCollection.ContactAssociationTypeEnum.Parent Then
                     ' Runs only when a parent-type contact becomes primary; clearing the flag does
                     ' nothing. The call is not awaited, so this method returns before other
                     ' contacts lose primary status.

@@ -751,7 +751,7 @@ Partial Public Class ContactAssociationViewModel
         Get
             ' The key is the name of the matching category option member, so user code can hide
             ' single choices without hiding the whole category field.
-            Dim result As TortenixCoreEnums.CheckVisibilityEnum = UserCodeCheckVisibility(NameOf(ContactID_ContactCategory_None))
+            Dim result As TortenixCoreEnums.CheckVisibilityEnum = UserCodeCheckVisibility("ContactID_ContactCategory_None")
             Select Case result
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
@@ -768,7 +768,7 @@ Partial Public Class ContactAssociationViewModel
     ''' </summary>
     Public ReadOnly Property ContactID_ContactCategory_User_Visible As Boolean
         Get
-            Dim result As TortenixCoreEnums.CheckVisibilityEnum = UserCodeCheckVisibility(NameOf(ContactID_ContactCategory_User))
+            Dim result As TortenixCoreEnums.CheckVisibilityEnum = UserCodeCheckVisibility("ContactID_ContactCategory_User")
             Select Case result
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
@@ -785,7 +785,7 @@ Partial Public Class ContactAssociationViewModel
     ''' </summary>
     Public ReadOnly Property ContactID_ContactCategory_XperiosTeacher_Visible As Boolean
         Get
-            Dim result As TortenixCoreEnums.CheckVisibilityEnum = UserCodeCheckVisibility(NameOf(ContactID_ContactCategory_XperiosTeacher))
+            Dim result As TortenixCoreEnums.CheckVisibilityEnum = UserCodeCheckVisibility("ContactID_ContactCategory_XperiosTeacher")
             Select Case result
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
@@ -799,7 +799,7 @@ Partial Public Class ContactAssociationViewModel
     End Property
     Public ReadOnly Property ContactID_ContactCategory_Prospect_Visible As Boolean
         Get
-            Dim result As TortenixCoreEnums.CheckVisibilityEnum = UserCodeCheckVisibility(NameOf(ContactID_ContactCategory_Prospect))
+            Dim result As TortenixCoreEnums.CheckVisibilityEnum = UserCodeCheckVisibility("ContactID_ContactCategory_Prospect")
             Select Case result
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
@@ -813,7 +813,7 @@ Partial Public Class ContactAssociationViewModel
     End Property
     Public ReadOnly Property ContactID_ContactCategory_Centre_Visible As Boolean
         Get
-            Dim result As TortenixCoreEnums.CheckVisibilityEnum = UserCodeCheckVisibility(NameOf(ContactID_ContactCategory_Centre))
+            Dim result As TortenixCoreEnums.CheckVisibilityEnum = UserCodeCheckVisibility("ContactID_ContactCategory_Centre")
             Select Case result
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
@@ -827,7 +827,7 @@ Partial Public Class ContactAssociationViewModel
     End Property
     Public ReadOnly Property ContactID_ContactCategory_Repairer_Visible As Boolean
         Get
-            Dim result As TortenixCoreEnums.CheckVisibilityEnum = UserCodeCheckVisibility(NameOf(ContactID_ContactCategory_Repairer))
+            Dim result As TortenixCoreEnums.CheckVisibilityEnum = UserCodeCheckVisibility("ContactID_ContactCategory_Repairer")
             Select Case result
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
@@ -841,7 +841,7 @@ Partial Public Class ContactAssociationViewModel
     End Property
     Public ReadOnly Property ContactID_ContactCategory_Debtor_Visible As Boolean
         Get
-            Dim result As TortenixCoreEnums.CheckVisibilityEnum = UserCodeCheckVisibility(NameOf(ContactID_ContactCategory_Debtor))
+            Dim result As TortenixCoreEnums.CheckVisibilityEnum = UserCodeCheckVisibility("ContactID_ContactCategory_Debtor")
             Select Case result
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False

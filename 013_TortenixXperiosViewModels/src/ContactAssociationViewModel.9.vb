@@ -34,7 +34,7 @@ Partial Public Class ContactAssociationViewModel
                 JobRoleLK = New List(Of LKJobRoleViewModel)
             End If
             RaisePropertyChanged(NameOf(AvailableJobRoleLK))
-            RaisePropertyChanged(NameOf(JobRole_DisplayName))
+            RaisePropertyChanged("JobRole_DisplayName")
 
             ' LoadLookup Persona
             Dim PersonaProxy As New PersonaProxy(UseMaster, False)
@@ -54,7 +54,7 @@ Partial Public Class ContactAssociationViewModel
                 PersonaLK = New List(Of LKPersonaViewModel)
             End If
             RaisePropertyChanged(NameOf(AvailablePersonaLK))
-            RaisePropertyChanged(NameOf(Persona_DisplayName))
+            RaisePropertyChanged("Persona_DisplayName")
         End If
 
         ' This runs on every call, even when the lookups were already loaded.

@@ -20,7 +20,7 @@ Partial Public Class ContactLedgerViewModelCollection
             Dim _rootvm As ContactViewModel = CType(RootViewModel, ContactViewModel)
             Select Case _rootvm.SelectedTabIndex
                 Case TabsEnum.TabPosts
-                    If _rootvm.DebtorViewModel.SelectedTabIndex = DebtorTabsEnum.Invoices Then Return True
+                    If _rootvm.DebtorViewModel.SelectedTabIndex = DebtorViewModel.TabIndexEnum.TabInvoices Then Return True
                 Case TabsEnum.TeacherTab
                     If _rootvm.TeacherViewModel.SelectedTabIndex = TeacherTabsEnum.Invoices Then Return True
                 Case TabsEnum.SchoolTab
@@ -44,7 +44,7 @@ Partial Public Class ContactLedgerViewModelCollection
             Dim _rootvm As ContactViewModel = CType(RootViewModel, ContactViewModel)
             Select Case _rootvm.SelectedTabIndex
                 Case TabsEnum.TabPosts
-                    If _rootvm.DebtorViewModel.SelectedTabIndex = DebtorTabsEnum.Ledger Then Return True
+                    If _rootvm.DebtorViewModel.SelectedTabIndex = DebtorViewModel.TabIndexEnum.TabLedger Then Return True
             End Select
         End If
 

@@ -23,12 +23,11 @@ Partial Public Class ContactLedgerViewModelCollection
             For Each DLInvoiceStub In reply.ModelList
                 ' Entries whose Identity is already listed are skipped, so overlapping lookups
                 ' never add a second view model for the same transaction.
-                If Not VmList.Any(Of IContactLedgerViewModel)(Function(vm) vm.Identity = DLInvoiceStub.Identity) Then
+                If Not VmList.Any(Function(vm) vm.Identity = DLInvoiceStub.Identity) Then
                     Dim dlInvoiceVmStub As New DLInvoiceViewModel(Me,
-                                                                        IsNew:=True,
-                                                                        Collection:=Nothing,
-                                                                        LKDLInvoiceViewModel:=New LKDLInvoiceViewModel With {.LKDLInvoiceModel = DLInvoiceStub},
-                                                                        IsExisting:=False) With {
+                                                                        True,
+                                                                        Nothing,
+                                                                        New LKDLInvoiceViewModel With {.LKDLInvoiceModel = DLInvoiceStub}) With {
                     .ShowDebtor = False,
                     .PaymentScheduleLoaded = True
                  }
@@ -56,12 +55,11 @@ Partial Public Class ContactLedgerViewModelCollection
                 reply = Await server.DLInvoiceLookupItemAsync(TransID)
                 If Not reply.Success Then Return reply.ToServerReplyContext
 
-                If Not VmList.Any(Of IContactLedgerViewModel)(Function(vm) vm.Identity = reply.Model.Identity) Then
+                If Not VmList.Any(Function(vm) vm.Identity = reply.Model.Identity) Then
                     Dim dlInvoiceVmStub As New DLInvoiceViewModel(Me,
-                                                                        IsNew:=True,
-                                                                        Collection:=Nothing,
-                                                                        LKDLInvoiceViewModel:=New LKDLInvoiceViewModel With {.LKDLInvoiceModel = reply.Model},
-                                                                        IsExisting:=False) With {
+                                                                        True,
+                                                                        Nothing,
+                                                                        New LKDLInvoiceViewModel With {.LKDLInvoiceModel = reply.Model}) With {
                     .ShowDebtor = False
                  }
                 End If
@@ -93,12 +91,11 @@ Partial Public Class ContactLedgerViewModelCollection
             If Not reply.Success Then Return reply.ToServerReplyContext
 
             For Each DLInvoiceStub In reply.ModelList
-                If Not VmList.Any(Of IContactLedgerViewModel)(Function(vm) vm.Identity = DLInvoiceStub.Identity) Then
+                If Not VmList.Any(Function(vm) vm.Identity = DLInvoiceStub.Identity) Then
                     Dim dlInvoiceVmStub As New DLInvoiceViewModel(Me,
-                                                                           IsNew:=True,
-                                                                           Collection:=Nothing,
-                                                                           LKDLInvoiceViewModel:=New LKDLInvoiceViewModel With {.LKDLInvoiceModel = DLInvoiceStub},
-                                                                           IsExisting:=False) With {
+                                                                           True,
+                                                                           Nothing,
+                                                                           New LKDLInvoiceViewModel With {.LKDLInvoiceModel = DLInvoiceStub}) With {
                     .ShowDebtor = True
                  }
                 End If
@@ -122,12 +119,11 @@ Partial Public Class ContactLedgerViewModelCollection
                 reply = Await server.DLAdjustmentLookupItemAsync(TransID)
                 If Not reply.Success Then Return reply.ToServerReplyContext
 
-                If Not VmList.Any(Of IContactLedgerViewModel)(Function(vm) vm.Identity = reply.Model.Identity) Then
+                If Not VmList.Any(Function(vm) vm.Identity = reply.Model.Identity) Then
                     Dim dlAdjustmentVmStub As New DLAdjustmentViewModel(Me,
-                                                               IsNew:=True,
-                                                               Collection:=Nothing,
-                                                               LKDLAdjustmentViewModel:=New LKDLAdjustmentViewModel With {.LKDLAdjustmentModel = reply.Model},
-                                                               IsExisting:=False)
+                                                               True,
+                                                               Nothing,
+                                                               New LKDLAdjustmentViewModel With {.LKDLAdjustmentModel = reply.Model})
                 End If
             End Using
         End If
@@ -155,10 +151,9 @@ Partial Public Class ContactLedgerViewModelCollection
 
         For Each dlInvoiceModel In reply.ModelList
             Dim dlInvoiceVmStub As New DLInvoiceViewModel(Me,
-                                                                    IsNew:=True,
-                                                                    Collection:=Nothing,
-                                                                    LKDLInvoiceViewModel:=New LKDLInvoiceViewModel With {.LKDLInvoiceModel = dlInvoiceModel},
-                                                                    IsExisting:=False) With {
+                                                                    True,
+                                                                    Nothing,
+                                                                    New LKDLInvoiceViewModel With {.LKDLInvoiceModel = dlInvoiceModel}) With {
                 .ShowDebtor = True
             }
         Next

@@ -10,7 +10,7 @@ Imports Tortenix.Xperios.ViewModels.Abstraction
 Imports Tortenix.Xperios.ViewModels.Interfaces
 
 Partial Public Class ContactViewModel
-    Implements Abstraction.IActivityServiceViewModel
+    Implements IActivityServiceViewModel
 
     ''' <summary>
     ''' Every load below is awaited before the next one starts, so each runs only after the previous

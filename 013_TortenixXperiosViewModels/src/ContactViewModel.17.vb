@@ -126,7 +126,7 @@ Partial Public Class ContactViewModel
         End If
 
         'Check more than one PrimaryContact check
-        If ContactAssociationViewModelCollection IsNot Nothing AndAlso ContactAssociationViewModelCollection.VmFilteredList.Count > 0 AndAlso ItemModel.IsModified AndAlso ContactAssociationViewModelCollection.ContactAssociationType = ContactAssociationViewModel.ContactAssociationTypeEnum.Key Then
+        If ContactAssociationViewModelCollection IsNot Nothing AndAlso ContactAssociationViewModelCollection.VmFilteredList.Count > 0 AndAlso ItemModel.IsModified AndAlso ContactAssociationViewModelCollection.ContactAssociationType = ContactAssociationViewModelCollection.ContactAssociationTypeEnum.Parent Then
             ' Check to see if there are more than one Primary Contact
             Dim pc = Aggregate x As ContactAssociationViewModel In ContactAssociationViewModelCollection.VmFilteredList
                       Where x.IsPrimaryContact

@@ -58,7 +58,7 @@ Partial Public Class ContactViewModel
           ' Debtor must hold a value once ErrorNumber is zero; reading .Value on an empty
           ' nullable throws.
           DebtorID = mreply1.ModelList(0).Debtor.Value
-          Dim mreply2 = Await DirectCast(DisplayContainerViewModel, DisplayContainerViewModel).LKViewModelCollection.DisplayContainerViewModel.SelectRecordCardAsync()
+          Dim mreply2 = Await CType(DirectCast(DisplayContainerViewModel, DisplayContainerViewModel).LKViewModelCollection, LKBaseViewModelCollection).DisplayContainerViewModel.SelectRecordCardAsync()
           ' The lookup list is only updated when the console is showing a contact lookup
           ' collection. Otherwise the new debtor does not appear until the list is reloaded.
           If TypeOf XperiosViewModel.ConsoleViewModel.DisplayContainerViewModel.LKViewModelCollection Is LKContactViewModelCollection Then

@@ -59,7 +59,7 @@ Partial Public Class ContactViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
         Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          If ViewMode = RecordCardEnums.ModeEnum.View Then
+          If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
             ' VB's = treats Nothing as equal to "", so in View mode both an empty and a missing
             ' town hide the field. In any other mode it stays visible.
             If Town = "" Then Return False Else Return True
@@ -121,7 +121,7 @@ Partial Public Class ContactViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
         Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          If ViewMode = RecordCardEnums.ModeEnum.View Then
+          If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
             If WebSiteURL = "" Then Return False Else Return True
           End If
           Return True
@@ -180,7 +180,7 @@ Partial Public Class ContactViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
         Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          If ViewMode = RecordCardEnums.ModeEnum.View Then
+          If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
             If WorkEmail = "" Then Return False Else Return True
           End If
           Return True
@@ -366,7 +366,7 @@ Partial Public Class ContactViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
         Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          If ViewMode = RecordCardEnums.ModeEnum.View Then
+          If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
             If BusinessType_BusinessTypeDsc = "" Then Return False Else Return True
           End If
           Return True
@@ -422,7 +422,7 @@ Partial Public Class ContactViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
         Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          If ViewMode = RecordCardEnums.ModeEnum.View Then
+          If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
             ' With no business type, the category reads 0 and the field is hidden in View mode.
             If BusinessType_BusinessTypeCategory = 0 Then Return False Else Return True
           End If

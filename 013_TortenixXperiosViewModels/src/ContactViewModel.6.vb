@@ -3,7 +3,7 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
 
 Partial Public Class ContactViewModel
-    Implements Bases.IActivityServiceViewModel
+    Implements IActivityServiceViewModel
 
     ''' <summary>
     ''' Lists the contact's roles in a fixed order, comma-separated and translated. A role appears
@@ -645,7 +645,7 @@ Partial Public Class ContactViewModel
             If value Then
                 System.Threading.Tasks.Task.Run(
                     Async Function()
-                        Await reloadAssociationsList()
+                        Await LoadContactAssociationLookupsAsync()
                     End Function)
 
             End If
@@ -668,7 +668,7 @@ Partial Public Class ContactViewModel
 
                 System.Threading.Tasks.Task.Run(
                     Async Function()
-                        Await reloadDebtorList()
+                        Await LoadDebtorAsync()
                     End Function)
 
             End If
@@ -691,7 +691,7 @@ Partial Public Class ContactViewModel
                 System.Threading.Tasks.Task.Run(
                     Async Function()
 
-                        Await reloadPupilList()
+                        Await LoadPupilAsync()
 
                     End Function)
             End If
@@ -712,7 +712,7 @@ Partial Public Class ContactViewModel
             If value Then
                 System.Threading.Tasks.Task.Run(
                     Async Function()
-                        Await reloadSchoolList()
+                        Await LoadSchoolAsync()
                     End Function)
 
             End If
@@ -735,7 +735,7 @@ Partial Public Class ContactViewModel
 
                 System.Threading.Tasks.Task.Run(
                     Async Function()
-                        Await reloadCentreList()
+                        Await LoadCentreAsync()
                     End Function)
 
             End If
@@ -767,7 +767,7 @@ Partial Public Class ContactViewModel
             If value Then
                 System.Threading.Tasks.Task.Run(
                     Async Function()
-                        Await reloadSelectRelatedPupils(Me)
+                        Await LoadContactRelatedPupilLookupsAsync()
                     End Function)
 
             End If

@@ -175,65 +175,65 @@ Partial Public Class ContactViewModel
             ' therefore evaluated when the toolbar is drawn, not once at definition time.
             ToolBarItems.Add(New ToolBarItem With {
                     .ToolBarItemKey = "MakeUser",
-                    .ToolBarToolTip = XperiosLanguage.GetLanguageString(NameOf(MakeUser), "Make this contact a User"),
+                    .ToolBarToolTip = XperiosLanguage.GetLanguageString("MakeUser", "Make this contact a User"),
                     .ButtonPath = "User",
-                    .ToolBarItemVisibleAction = Function() ShowToolBarTool(NameOf(MakeUser))
+                    .ToolBarItemVisibleAction = Function() ShowToolBarTool("MakeUser")
                 })
 
             ToolBarItems.Add(New ToolBarItem With {
                     .ToolBarItemKey = "MakeTeacher",
-                    .ToolBarToolTip = XperiosLanguage.GetLanguageString(NameOf(MakeTeacher), "Make this contact a Teacher"),
+                    .ToolBarToolTip = XperiosLanguage.GetLanguageString("MakeTeacher", "Make this contact a Teacher"),
                     .ButtonPath = "Teacher",
-                    .ToolBarItemVisibleAction = Function() ShowToolBarTool(NameOf(MakeTeacher))
+                    .ToolBarItemVisibleAction = Function() ShowToolBarTool("MakeTeacher")
                 })
 
             ToolBarItems.Add(New ToolBarItem With {
                     .ToolBarItemKey = "MakeDebtor",
-                    .ToolBarToolTip = XperiosLanguage.GetLanguageString(NameOf(MakeDebtor), "Make this contact a Debtor"),
+                    .ToolBarToolTip = XperiosLanguage.GetLanguageString("MakeDebtor", "Make this contact a Debtor"),
                     .ButtonPath = "Debtor",
-                    .ToolBarItemVisibleAction = Function() ShowToolBarTool(NameOf(MakeDebtor))
+                    .ToolBarItemVisibleAction = Function() ShowToolBarTool("MakeDebtor")
                 })
 
             ToolBarItems.Add(New ToolBarItem With {
                     .ToolBarItemKey = "MakePupil",
-                    .ToolBarToolTip = XperiosLanguage.GetLanguageString(NameOf(MakePupil), "Make this contact a Pupil"),
+                    .ToolBarToolTip = XperiosLanguage.GetLanguageString("MakePupil", "Make this contact a Pupil"),
                     .ButtonPath = "Pupil",
-                    .ToolBarItemVisibleAction = Function() ShowToolBarTool(NameOf(MakePupil))
+                    .ToolBarItemVisibleAction = Function() ShowToolBarTool("MakePupil")
                 })
 
             ToolBarItems.Add(New ToolBarItem With {
                     .ToolBarItemKey = "MakeRepairer",
-                    .ToolBarToolTip = XperiosLanguage.GetLanguageString(NameOf(MakeRepairer), "Make this contact a Repairer"),
+                    .ToolBarToolTip = XperiosLanguage.GetLanguageString("MakeRepairer", "Make this contact a Repairer"),
                     .ButtonPath = "Repairer",
-                    .ToolBarItemVisibleAction = Function() ShowToolBarTool(NameOf(MakeRepairer))
+                    .ToolBarItemVisibleAction = Function() ShowToolBarTool("MakeRepairer")
                 })
 
             ToolBarItems.Add(New ToolBarItem With {
                     .ToolBarItemKey = "MakeSchool",
-                    .ToolBarToolTip = XperiosLanguage.GetLanguageString(NameOf(MakeSchool), "Make this contact a School"),
+                    .ToolBarToolTip = XperiosLanguage.GetLanguageString("MakeSchool", "Make this contact a School"),
                     .ButtonPath = "School",
-                    .ToolBarItemVisibleAction = Function() ShowToolBarTool(NameOf(MakeSchool))
+                    .ToolBarItemVisibleAction = Function() ShowToolBarTool("MakeSchool")
                 })
 
             ToolBarItems.Add(New ToolBarItem With {
                     .ToolBarItemKey = "MakeCentre",
-                    .ToolBarToolTip = XperiosLanguage.GetLanguageString(NameOf(MakeCentre), "Make this contact a Centre"),
+                    .ToolBarToolTip = XperiosLanguage.GetLanguageString("MakeCentre", "Make this contact a Centre"),
                     .ButtonPath = "Centre",
-                    .ToolBarItemVisibleAction = Function() ShowToolBarTool(NameOf(MakeCentre))
+                    .ToolBarItemVisibleAction = Function() ShowToolBarTool("MakeCentre")
                 })
 
             ToolBarItems.Add(New ToolBarItem With {
                     .ToolBarItemKey = "SplitPupil",
-                    .ToolBarToolTip = XperiosLanguage.GetLanguageString(NameOf(SplitPupil), "Split Pupil and Debtor"),
+                    .ToolBarToolTip = XperiosLanguage.GetLanguageString("SplitPupil", "Split Pupil and Debtor"),
                     .ButtonPath = "Split",
-                    .ToolBarItemVisibleAction = Function() ShowToolBarTool(NameOf(SplitPupil))
+                    .ToolBarItemVisibleAction = Function() ShowToolBarTool("SplitPupil")
                 })
 
             ToolBarItems.Add(New ToolBarItem With {
                     .ToolBarItemKey = "SwapDebtor",
-                    .ToolBarToolTip = XperiosLanguage.GetLanguageString(NameOf(SwapDebtor), "Swap the Debtor with Contact 1"),
+                    .ToolBarToolTip = XperiosLanguage.GetLanguageString("SwapDebtor", "Swap the Debtor with Contact 1"),
                     .ButtonPath = "SwapDebtor",
-                    .ToolBarItemVisibleAction = Function() ShowToolBarTool(NameOf(SwapDebtor))
+                    .ToolBarItemVisibleAction = Function() ShowToolBarTool("SwapDebtor")
                 })
 
             ToolBarItems.Add(New ToolBarItem With {
@@ -244,30 +244,30 @@ Partial Public Class ContactViewModel
             'Displays Repair Association
             ToolBarItems.Add(New ToolBarItem With {
                     .ToolBarItemKey = "AssociateContact",
-                    .ToolBarToolTip = XperiosLanguage.GetLanguageString(NameOf(AssociateContact), "Associate Contact to an Organisation"),
+                    .ToolBarToolTip = XperiosLanguage.GetLanguageString("AssociateContact", "Associate Contact to an Organisation"),
                     .ButtonPath = "AssociateFind",
-                    .ToolBarItemVisibleAction = Function() ShowToolBarTool(NameOf(AssociateContact))
+                    .ToolBarItemVisibleAction = Function() ShowToolBarTool("AssociateContact")
                 })
 
             ToolBarItems.Add(New ToolBarItem With {
                     .ToolBarItemKey = "ReturnToEdit",
-                    .ToolBarToolTip = XperiosLanguage.GetLanguageString(NameOf(ReturnToEdit), "Return to Edit Mode"),
+                    .ToolBarToolTip = XperiosLanguage.GetLanguageString("ReturnToEdit", "Return to Edit Mode"),
                     .ButtonPath = "ExitWindow",
-                    .ToolBarItemVisibleAction = Function() ShowToolBarTool(NameOf(ReturnToEdit))
+                    .ToolBarItemVisibleAction = Function() ShowToolBarTool("ReturnToEdit")
                 })
 
             ToolBarItems.Add(New ToolBarItem With {
                     .ToolBarItemKey = "AddAssociation",
-                    .ToolBarToolTip = XperiosLanguage.GetLanguageString(NameOf(AddAssociation), "Add Association"),
+                    .ToolBarToolTip = XperiosLanguage.GetLanguageString("AddAssociation", "Add Association"),
                     .ButtonPath = "AcceptContact",
-                    .ToolBarItemVisibleAction = Function() ShowToolBarTool(NameOf(AddAssociation))
+                    .ToolBarItemVisibleAction = Function() ShowToolBarTool("AddAssociation")
                 })
 
             ToolBarItems.Add(New ToolBarItem With {
                     .ToolBarItemKey = "DeleteAssociation",
-                    .ToolBarToolTip = XperiosLanguage.GetLanguageString(NameOf(DeleteAssociation), "Delete Association"),
+                    .ToolBarToolTip = XperiosLanguage.GetLanguageString("DeleteAssociation", "Delete Association"),
                     .ButtonPath = "AssociateDelete",
-                    .ToolBarItemVisibleAction = Function() ShowToolBarTool(NameOf(DeleteAssociation))
+                    .ToolBarItemVisibleAction = Function() ShowToolBarTool("DeleteAssociation")
                 })
 
             ' The order sets the final button order: this card's tools, then the access tools,

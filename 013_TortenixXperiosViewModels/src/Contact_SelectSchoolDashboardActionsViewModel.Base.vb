@@ -67,7 +67,7 @@ Public Class Contact_SelectSchoolDashboardActionsViewModel
             ' A user-defined label takes priority. Otherwise the language string keyed by the data
             ' dictionary name is used, with the English text as fallback.
             If UserGetLabelDsc(NameOf(ContactID), LabelString) = False Then
-                LabelString = XperiosLanguage.GetLanguageString(NameOf(ModelPropertyDataDictionary.ContactID), "Contact ID")
+                LabelString = XperiosLanguage.GetLanguageString("ContactID", "Contact ID")
             End If
             Return LabelString
         End Get
@@ -146,7 +146,7 @@ Public Class Contact_SelectSchoolDashboardActionsViewModel
         Get
             Dim LabelString As String = ""
             If UserGetLabelDsc(NameOf(DDAccountName), LabelString) = False Then
-                LabelString = XperiosLanguage.GetLanguageString(NameOf(ModelPropertyDataDictionary.DDAccountName), "DDAccount Name")
+                LabelString = XperiosLanguage.GetLanguageString("DDAccountName", "DDAccount Name")
             End If
             Return LabelString
         End Get
@@ -204,7 +204,7 @@ Public Class Contact_SelectSchoolDashboardActionsViewModel
         Get
             Dim LabelString As String = ""
             If UserGetLabelDsc(NameOf(DDAccountNo), LabelString) = False Then
-                LabelString = XperiosLanguage.GetLanguageString(NameOf(ModelPropertyDataDictionary.DDAccountNo), "DDAccount No")
+                LabelString = XperiosLanguage.GetLanguageString("DDAccountNo", "DDAccount No")
             End If
             Return LabelString
         End Get
@@ -259,7 +259,7 @@ Public Class Contact_SelectSchoolDashboardActionsViewModel
         Get
             Dim LabelString As String = ""
             If UserGetLabelDsc(NameOf(DDAmount), LabelString) = False Then
-                LabelString = XperiosLanguage.GetLanguageString(NameOf(ModelPropertyDataDictionary.DDAmount), "DDAmount")
+                LabelString = XperiosLanguage.GetLanguageString("DDAmount", "DDAmount")
             End If
             Return LabelString
         End Get
@@ -316,7 +316,7 @@ Public Class Contact_SelectSchoolDashboardActionsViewModel
         Get
             Dim LabelString As String = ""
             If UserGetLabelDsc(NameOf(DDSortCode), LabelString) = False Then
-                LabelString = XperiosLanguage.GetLanguageString(NameOf(ModelPropertyDataDictionary.DDSortCode), "DDSort Code")
+                LabelString = XperiosLanguage.GetLanguageString("DDSortCode", "DDSort Code")
             End If
             Return LabelString
         End Get
@@ -376,7 +376,7 @@ Public Class Contact_SelectSchoolDashboardActionsViewModel
         Get
             Dim LabelString As String = ""
             If UserGetLabelDsc(NameOf(DDStartDate), LabelString) = False Then
-                LabelString = XperiosLanguage.GetLanguageString(NameOf(ModelPropertyDataDictionary.DDStartDate), "DDStart Date")
+                LabelString = XperiosLanguage.GetLanguageString("DDStartDate", "DDStart Date")
             End If
             Return LabelString
         End Get

@@ -1012,29 +1012,29 @@ Partial Public Class CustomerAssociationViewModel
                 ' with " And ". For example, with the Configured and TestDatabase bits set the
                 ' result is "Configured And Test Database"; with no listed bit set it is "". A
                 ' flag whose enum value is 0 can never match this test.
-                If (Me.CustomerID_Status And Models.CustomerModel.CustomerStatusEnum.Unconfigured) <> 0 Then
+                If (Me.CustomerID_Status And Models.CustomerModel.StatusEnum.Unconfigured) <> 0 Then
                     ' The separator is added only once some text exists, so the result never
                     ' starts with " And ".
                     If ReturnStr <> "" Then ReturnStr = ReturnStr + " And "
                     ReturnStr = ReturnStr + "Unconfigured"
                 End If
-                If (Me.CustomerID_Status And Models.CustomerModel.CustomerStatusEnum.Configured) <> 0 Then
+                If (Me.CustomerID_Status And Models.CustomerModel.StatusEnum.Configured) <> 0 Then
                     If ReturnStr <> "" Then ReturnStr = ReturnStr + " And "
                     ReturnStr = ReturnStr + "Configured"
                 End If
-                If (Me.CustomerID_Status And Models.CustomerModel.CustomerStatusEnum.MaintenanceMode) <> 0 Then
+                If (Me.CustomerID_Status And Models.CustomerModel.StatusEnum.MaintenanceMode) <> 0 Then
                     If ReturnStr <> "" Then ReturnStr = ReturnStr + " And "
                     ReturnStr = ReturnStr + "Maintenance Mode"
                 End If
-                If (Me.CustomerID_Status And Models.CustomerModel.CustomerStatusEnum.DemoDatabase) <> 0 Then
+                If (Me.CustomerID_Status And Models.CustomerModel.StatusEnum.DemoDatabase) <> 0 Then
                     If ReturnStr <> "" Then ReturnStr = ReturnStr + " And "
                     ReturnStr = ReturnStr + "Demo Database"
                 End If
-                If (Me.CustomerID_Status And Models.CustomerModel.CustomerStatusEnum.TestDatabase) <> 0 Then
+                If (Me.CustomerID_Status And Models.CustomerModel.StatusEnum.TestDatabase) <> 0 Then
                     If ReturnStr <> "" Then ReturnStr = ReturnStr + " And "
                     ReturnStr = ReturnStr + "Test Database"
                 End If
-                If (Me.CustomerID_Status And Models.CustomerModel.CustomerStatusEnum.EvaluationDatabase) <> 0 Then
+                If (Me.CustomerID_Status And Models.CustomerModel.StatusEnum.EvaluationDatabase) <> 0 Then
                     If ReturnStr <> "" Then ReturnStr = ReturnStr + " And "
                     ReturnStr = ReturnStr + "Evaluation Database"
                 End If
@@ -1740,9 +1740,9 @@ Partial Public Class CustomerAssociationViewModel
                 ' Federated holds a single value, not a bit set. A value not listed here yields an
                 ' empty string rather than an error.
                 Select Case Me.CustomerID_Federated
-                    Case Models.CustomerModel.CustomerFederatedEnum.None
+                    Case Models.CustomerModel.FederatedEnum.None
                         ReturnStr = "None"
-                    Case Models.CustomerModel.CustomerFederatedEnum.MyGovScot
+                    Case Models.CustomerModel.FederatedEnum.MyGovScot
                         ReturnStr = "MyGovScot"
                     Case Else
                         ReturnStr = ""
@@ -1847,15 +1847,15 @@ Partial Public Class CustomerAssociationViewModel
             If UserGetFormattedValue(NameOf(CustomerID_CustomerType), ReturnStr) = False Then
                 ' CustomerType is also read as a bit set. For example, Invoiced plus PayAsYouGo
                 ' gives "Invoiced And Pay as You Go".
-                If (Me.CustomerID_CustomerType And Models.CustomerModel.CustomerCustomerTypeEnum.Invoiced) <> 0 Then
+                If (Me.CustomerID_CustomerType And Models.CustomerModel.CustomerTypeEnum.Invoiced) <> 0 Then
                     If ReturnStr <> "" Then ReturnStr = ReturnStr + " And "
                     ReturnStr = ReturnStr + "Invoiced"
                 End If
-                If (Me.CustomerID_CustomerType And Models.CustomerModel.CustomerCustomerTypeEnum.PayAsYouGo) <> 0 Then
+                If (Me.CustomerID_CustomerType And Models.CustomerModel.CustomerTypeEnum.PayAsYouGo) <> 0 Then
                     If ReturnStr <> "" Then ReturnStr = ReturnStr + " And "
                     ReturnStr = ReturnStr + "Pay as You Go"
                 End If
-                If (Me.CustomerID_CustomerType And Models.CustomerModel.CustomerCustomerTypeEnum.AnnualCommitment) <> 0 Then
+                If (Me.CustomerID_CustomerType And Models.CustomerModel.CustomerTypeEnum.AnnualCommitment) <> 0 Then
                     If ReturnStr <> "" Then ReturnStr = ReturnStr + " And "
                     ReturnStr = ReturnStr + "AnnualCommitment"
                 End If

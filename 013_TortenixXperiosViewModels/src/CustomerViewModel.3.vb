@@ -640,30 +640,30 @@ Partial Public Class CustomerViewModel
 
             ' Unconfigured is matched by equality, not by a bit test, so it shows only when Status
             ' holds exactly that value and no other flag.
-            If Status = enumTenantStatus.Unconfigured Then
+            If Status = CustomerModel.StatusEnum.Unconfigured Then
                 If returnValue <> "" Then returnValue &= " And "
                 returnValue &= "Unconfigured"
             End If
             ' The remaining flags are bit tests, so several can apply at once. For example, a
             ' Status with the Configured and DemoDB bits set gives "Configured And Demo Database".
-            If (Status And enumTenantStatus.Configured) <> 0 Then
+            If (Status And CustomerModel.StatusEnum.Configured) <> 0 Then
                 ' " And " is added only between parts, so a single flag yields its name alone.
                 If returnValue <> "" Then returnValue &= " And "
                 returnValue &= "Configured"
             End If
-            If (Status And enumTenantStatus.MaintenanceMode) <> 0 Then
+            If (Status And CustomerModel.StatusEnum.MaintenanceMode) <> 0 Then
                 If returnValue <> "" Then returnValue &= " And "
                 returnValue &= "Maintenance Mode"
             End If
-            If (Status And enumTenantStatus.DemoDB) <> 0 Then
+            If (Status And CustomerModel.StatusEnum.DemoDatabase) <> 0 Then
                 If returnValue <> "" Then returnValue &= " And "
                 returnValue &= "Demo Database"
             End If
-            If (Status And enumTenantStatus.testDB) <> 0 Then
+            If (Status And CustomerModel.StatusEnum.TestDatabase) <> 0 Then
                 If returnValue <> "" Then returnValue &= " And "
                 returnValue &= "Test Database"
             End If
-            If (Status And enumTenantStatus.EvaluationDB) <> 0 Then
+            If (Status And CustomerModel.StatusEnum.EvaluationDatabase) <> 0 Then
                 If returnValue <> "" Then returnValue &= " And "
                 returnValue &= "Evaluation Database"
             End If

@@ -608,7 +608,7 @@ Partial Public Class CustomerViewModel
                 ' The demo check reads the Status of XperiosViewModel.CurrentCustomerModel, not
                 ' this record's Status. Which record is being edited makes no difference to
                 ' whether these defaults are applied.
-                If (XperiosViewModel.CurrentCustomerModel.Status And XperiosEnums.CustomerStatusMask.DemoDatabaseMask) <> 0 Then
+                If (XperiosViewModel.CurrentCustomerModel.Status And CustomerModel.StatusEnum.DemoDatabase) <> 0 Then
                     ' Switching to SagePay seeds the password, client key and reference. Switching
                     ' to any other provider blanks those three, overwriting anything already
                     ' typed.
@@ -700,9 +700,9 @@ Partial Public Class CustomerViewModel
                 ' VB evaluates And before Or, so this is true when any one of the demo, evaluation
                 ' or test bits is set in this record's Status. Those records get the sandbox
                 ' endpoints and all others get the live endpoints.
-                If Status And XperiosEnums.CustomerStatusMask.DemoDatabaseMask Or
-                        Status And XperiosEnums.CustomerStatusMask.EvaluationMask Or
-                        Status And XperiosEnums.CustomerStatusMask.TestDatabaseMask Then
+                If Status And CustomerModel.StatusEnum.DemoDatabase Or
+                        Status And CustomerModel.StatusEnum.EvaluationDatabase Or
+                        Status And CustomerModel.StatusEnum.TestDatabase Then
 
                     Me.PaymentProviderAPIUrl = "https://sandbox.opayo.eu.elavon.com/api/v1/"
                     Me.PaymentProviderPortalUrl = "https://sandbox.opayo.eu.elavon.com/gateway/service/vspserver-register.vsp"

@@ -7,7 +7,10 @@ Public Partial Class DLInvoiceLineViewModel
        ''' <summary>
        ''' A line takes its transaction number from its invoice, so setting it here is rejected.
        ''' </summary>
-       Public Overrides WriteOnly Property TransNo As Integer
+       Public Overrides Property TransNo As Integer
+           Get
+               Return DLInvoiceViewModel.TransNo
+           End Get
            Set(ByVal value As Integer)
                Throw New Exception("Invalid attempt to set TransNo on DLInvoiceLine")
            End Set
@@ -30,7 +33,10 @@ Public Partial Class DLInvoiceLineViewModel
        ''' <summary>
        ''' A line takes its date from its invoice, so setting it here is rejected.
        ''' </summary>
-       Public Overrides WriteOnly Property TransDate As Date
+       Public Overrides Property TransDate As Date
+           Get
+               Return DLInvoiceViewModel.TransDate
+           End Get
            Set(ByVal value As Date)
                Throw New Exception("Invalid attempt to set TransDate on DLInvoiceLine")
            End Set
@@ -85,8 +91,6 @@ Public Partial Class DLInvoiceLineViewModel
                Return XperiosLanguage.GetLanguageString("RemoveDiscountCode_ToolTip", "Remove the Discount Code")
            End Get
        End Property
-
-       Private _IsCalculating As Boolean
 
        Public Overrides ReadOnly Property TransValue_Label As String
            Get
@@ -383,15 +387,14 @@ Public Partial Class DLInvoiceLineViewModel
            Select Case PropertyName
 
                Case "VATCode"
-                   ' Setting VATRate re-enters this method as a "VATRate" change. The 500 ms
-                   ' debounce folds both requests into one calculation.
+                   ' Setting VATRate re-enters this method as a "VATRate" change, which
+                   ' recalculates again.
                    Me.VATRate = VATCode_VATCodeLK.VATRate
-                   DebounceCalculateFee(500)
+                   CalculateFee()
 
-               ' Each of these fields feeds the fee. Rapid edits are debounced so only the last
-               ' change within 500 ms recalculates.
+               ' Each of these fields feeds the fee.
                Case "Cost", "Discount", "Bursary1Amt", "Bursary2Amt", "VATRate", "Remission", "RemissionAmt", "SubsidyAmt", "DiscountCodeAmt", "ServiceType"
-                   DebounceCalculateFee(500)
+                   CalculateFee()
 
                ' Special handlers for the bursary so unchecking the checkbox will reset the bursary amount to zero
                Case "Bursary1"

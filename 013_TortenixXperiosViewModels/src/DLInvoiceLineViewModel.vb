@@ -39,7 +39,7 @@ Partial Public Class DLInvoiceLineViewModel
         End Set
     End Property
 #Region "Property ActivityRate"
-    <VSEditor(pTableName:="tblDLInvoiceLine", pColumnName:="ActivityRate")> Public Property ActivityRate As Nullable(Of Guid)
+    <VSEditor("tblDLInvoiceLine", "ActivityRate")> Public Property ActivityRate As Nullable(Of Guid)
         Get
             ' Design mode returns a non-null placeholder, so HasValue is True and the designer
             ' shows the field as ticked and visible.
@@ -166,7 +166,7 @@ Partial Public Class DLInvoiceLineViewModel
     End Property
 #End Region
 #Region "Property Bursary1"
-    <VSEditor(pTableName:="tblDLInvoiceLine", pColumnName:="Bursary1")> Public Property Bursary1 As Nullable(Of Guid)
+    <VSEditor("tblDLInvoiceLine", "Bursary1")> Public Property Bursary1 As Nullable(Of Guid)
         Get
             If IsDesignMode() Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             If (Me.ItemModel IsNot Nothing) Then
@@ -277,7 +277,7 @@ Partial Public Class DLInvoiceLineViewModel
             Return value
         End Get
     End Property
-    <VSEditor(pTableName:="tblDLInvoiceLine", pColumnName:="Bursary1Amt")> Public Property Bursary1Amt As Decimal
+    <VSEditor("tblDLInvoiceLine", "Bursary1Amt")> Public Property Bursary1Amt As Decimal
         Get
             ' Design mode returns 1 so the designer shows a non-zero amount and the field stays
             ' visible in detail view.
@@ -359,7 +359,7 @@ Partial Public Class DLInvoiceLineViewModel
     ''' Bursary2 follows the same pattern as Bursary1 and shares AvailableBursaryLK for its default
     ''' pick.
     ''' </summary>
-    <VSEditor(pTableName:="tblDLInvoiceLine", pColumnName:="Bursary2")> Public Property Bursary2 As Nullable(Of Guid)
+    <VSEditor("tblDLInvoiceLine", "Bursary2")> Public Property Bursary2 As Nullable(Of Guid)
         Get
             If IsDesignMode() Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             If (Me.ItemModel IsNot Nothing) Then
@@ -463,7 +463,7 @@ Partial Public Class DLInvoiceLineViewModel
             Return value
         End Get
     End Property
-    <VSEditor(pTableName:="tblDLInvoiceLine", pColumnName:="Bursary2Amt")> Public Property Bursary2Amt As Decimal
+    <VSEditor("tblDLInvoiceLine", "Bursary2Amt")> Public Property Bursary2Amt As Decimal
         Get
             If IsDesignMode() Then Return 1
             If (Me.ItemModel IsNot Nothing) Then
@@ -539,7 +539,7 @@ Partial Public Class DLInvoiceLineViewModel
     ''' MaxLength is declared on the attribute for the editor. This setter passes the text to the
     ''' model as given.
     ''' </summary>
-    <VSEditor(pTableName:="tblDLInvoiceLine", pColumnName:="CalculationDsc", MaxLength:=10000)> Public Property CalculationDsc As String
+    <VSEditor("tblDLInvoiceLine", "CalculationDsc", MaxLength:=10000)> Public Property CalculationDsc As String
         Get
             If IsDesignMode() Then Return "(CalculationDsc Value)"
             If (Me.ItemModel IsNot Nothing) Then
@@ -628,7 +628,7 @@ Partial Public Class DLInvoiceLineViewModel
             Return value
         End Get
     End Property
-    <VSEditor(pTableName:="tblDLInvoiceLine", pColumnName:="Cost")> Public Property Cost As Decimal
+    <VSEditor("tblDLInvoiceLine", "Cost")> Public Property Cost As Decimal
         Get
             If IsDesignMode() Then Return 1
             If (Me.ItemModel IsNot Nothing) Then
@@ -709,7 +709,7 @@ Partial Public Class DLInvoiceLineViewModel
             Return value
         End Get
     End Property
-    <VSEditor(pTableName:="tblDLInvoiceLine", pColumnName:="DeliveryCharge")> Public Property DeliveryCharge As Decimal
+    <VSEditor("tblDLInvoiceLine", "DeliveryCharge")> Public Property DeliveryCharge As Decimal
         Get
             If IsDesignMode() Then Return 1
             If (Me.ItemModel IsNot Nothing) Then

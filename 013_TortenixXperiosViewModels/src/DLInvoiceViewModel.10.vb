@@ -10,6 +10,11 @@ Partial Public Class DLInvoiceViewModel
     End Function
 
 
+    ''' <summary>
+    ''' Set once the invoice's payment schedule (and its lines) are in the collection.
+    ''' </summary>
+    Public Property PaymentScheduleLoaded As Boolean
+
     Public Async Function LoadPaymentScheduleLookupsAsync() As Task(Of ServerReplyContext)
         If Not PaymentScheduleLoaded Then
             ' Skipped when the schedule is already in the collection or none is set;

@@ -178,6 +178,16 @@ Partial Public Class DatabaseManagerViewModel
         Return Reply
     End Function
 
+    ''' <summary>Thread pool work item: syncs the cache entry held in the state array.</summary>
+    Private Async Sub UpdateThreadPoolCallbackAsync(State As Object)
+        Await SyncDatabaseAsync(State)
+    End Sub
+
+    ''' <summary>Thread pool work item: writes the queued takes to the local database.</summary>
+    Private Async Sub SyncUpdateQueueTickEvent(State As Object)
+        Await ProcessSyncUpdateQueueAsync()
+    End Sub
+
 #End Region
 
 End Class

@@ -28,7 +28,7 @@ Partial Public Class DatabaseManagerViewModel
                             ' An offset of zero marks a table's first batch, so its start is shown
                             ' once.
                             If SyncBean.Offset = 0 Then
-                                DisplayMessageAction(SyncBean.SyncTable.ResolvedTableName, SyncBean.SyncTable.TableName, FormatTimeSpan(SyncSW), False)
+                                DisplayMessageAction.Invoke(SyncBean.SyncTable.ResolvedTableName, SyncBean.SyncTable.TableName, FormatTimeSpan(SyncSW), False)
                             End If
                             Dim UMI As System.Reflection.MethodInfo = ProxyHelper.GetProxyUpdateListToSyncMethod(SyncBean.SyncTable.TableName)
                             If UMI IsNot Nothing Then
@@ -84,7 +84,7 @@ Partial Public Class DatabaseManagerViewModel
                         Catch ex As Exception
                             PerStr = ""
                         End Try
-                        DisplayMessageAction(SyncBean.SyncTable.ResolvedTableName, SyncBean.SyncTable.TableName & Str, PerStr & " " & FormatTimeSpan(SyncSW), False)
+                        DisplayMessageAction.Invoke(SyncBean.SyncTable.ResolvedTableName, SyncBean.SyncTable.TableName & Str, PerStr & " " & FormatTimeSpan(SyncSW), False)
                     End If
                 End If
             Loop While Not SyncCancellationTokenSource.Token.IsCancellationRequested AndAlso Not SyncUpdateQueue.IsCompleted
@@ -97,9 +97,9 @@ Partial Public Class DatabaseManagerViewModel
 
     Public Async Function RunXperiosTasksMonitorLoopAsync(ct As CancellationToken) As Task(Of ServerReplyContext)
         Dim RC As ServerReplyContext = Nothing
-        Dim PT As New PeriodicTimer(TimeSpan.FromSeconds(60))
         Try
-            While Await PT.WaitForNextTickAsync(ct)
+            While True
+                Await Task.Delay(TimeSpan.FromSeconds(60), ct)
                 If ct.IsCancellationRequested Then Exit While
                 ' Counting waits until a running sync ends, checking each second. Cancelling
                 ' during the wait ends the loop.
@@ -155,7 +155,7 @@ Partial Public Class DatabaseManagerViewModel
             ' Per-type buttons are updated only while the Tasks band is the selected main menu
             ' item. Otherwise only TaskCnt is stored.
             If XperiosViewModel.ConsoleViewModel.CurrentSelectedMainMenuItem IsNot Nothing AndAlso XperiosViewModel.ConsoleViewModel.CurrentSelectedMainMenuItem.ItemKey = "Tasks_Band" Then
-                Dim TBI2 = (From X In XperiosViewModel.ConsoleViewModel.CurrentMenuSubItems Where X.ToolBarItemKey = TaskType.Id).FirstOrDefault
+                Dim TBI2 = (From X In XperiosViewModel.ConsoleViewModel.CurrentMenuSubItems Where X.ToolBarItemKey = TaskType.TaskType).FirstOrDefault
                 If TBI2 IsNot Nothing Then
                     TBI2.ButtonCountInfo = VMC.TaskCount
                 End If

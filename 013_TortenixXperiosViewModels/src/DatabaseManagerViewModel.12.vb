@@ -30,10 +30,10 @@ Partial Public Class DatabaseManagerViewModel
 
             ' The role starts with no flags set. A user whose claims name neither role is
             ' stored with no role.
-            If claims.ZendevioRole.ToLower.Contains("administrator", StringComparison.CurrentCultureIgnoreCase) Then
+            If claims.ZendevioRole.ToLower.Contains("administrator") Then
                 role = ZendevioContactModel.ZendevioRoleEnum.Administrator
             End If
-            If claims.ZendevioRole.ToLower.Contains("translator", StringComparison.CurrentCultureIgnoreCase) Then
+            If claims.ZendevioRole.ToLower.Contains("translator") Then
                 ' The translator flag is combined with Or, so a user with both roles keeps
                 ' Administrator.
                 role = role Or ZendevioContactModel.ZendevioRoleEnum.Translator
@@ -125,7 +125,7 @@ Partial Public Class DatabaseManagerViewModel
         ' With no customer selected, the action is cancelled without reopening anything.
         If ProxyHelper.CustomerNo > 0 Then
 
-            Dim result = Await Tortenix.Xperios.DataProxy.LocalDatabase.OpenLocalDatabase(ProxyHelper.CustomerNo, False, Nothing)
+            Dim result = Await LocalDatabase.OpenLocalDatabase(ProxyHelper.CustomerNo, False, Nothing)
 
             If Not result.Success Then
                 DisplayErrorMessage("Cancel Open", result.ErrorContext, True, Nothing)

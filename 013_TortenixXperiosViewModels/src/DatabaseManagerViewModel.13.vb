@@ -35,6 +35,7 @@ Partial Public Class DatabaseManagerViewModel
         Tortenix_Single_Database
         Tortenix_Multi_Database
         Sync
+        NotSet
     End Enum
 
     Public Shared Async Function SaveUserAccountAsync(UserAccountModel As UserAccountModel) As Task(Of ServerReplyContext)

@@ -238,9 +238,9 @@ Partial Public Class DatabaseManagerViewModel
             ' item. Otherwise only the band total below is refreshed.
             If XperiosViewModel.ConsoleViewModel.CurrentSelectedMainMenuItem IsNot Nothing _
                     AndAlso XperiosViewModel.ConsoleViewModel.CurrentSelectedMainMenuItem.ItemKey = "Tasks_Band" Then  'Tasks_Band
-                ' Sub items are matched to task types by GUID. A task type with no visible sub
+                ' Sub items are matched to task types by key. A task type with no visible sub
                 ' item is still counted in the total.
-                Dim CurrentLateralItem As ToolBarItem = XperiosViewModel.ConsoleViewModel.CurrentMenuSubItems.Where(Function(X As ToolBarItem) X.SubItemGUID = XperiosTaskType.GUID).FirstOrDefault
+                Dim CurrentLateralItem As ToolBarItem = XperiosViewModel.ConsoleViewModel.CurrentMenuSubItems.Where(Function(X As ToolBarItem) X.ToolBarItemKey = XperiosTaskType.TaskType).FirstOrDefault
                 If CurrentLateralItem IsNot Nothing Then
                     CurrentLateralItem.ButtonCountInfo = XperiosTaskType.TaskCnt
                 End If

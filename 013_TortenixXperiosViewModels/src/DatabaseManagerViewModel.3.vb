@@ -101,9 +101,9 @@ Partial Public Class DatabaseManagerViewModel
     Public ReadOnly Property Login_Visible As Boolean
         Get
             Return SelectedUserAccount IsNot Nothing AndAlso
-                ((SelectedUserAccount.AccountType = UserAccountViewModel.AccountTypeEnum.Standard_Account AndAlso
+                ((SelectedUserAccount.AccountType = UserAccountModel.AccountTypeEnum.Zendevio AndAlso
                   Not XperiosViewModel.ConsoleViewModel.LoggedIn) OrElse
-                 (SelectedUserAccount.AccountType <> UserAccountViewModel.AccountTypeEnum.Standard_Account AndAlso
+                 (SelectedUserAccount.AccountType <> UserAccountModel.AccountTypeEnum.Zendevio AndAlso
                   (SelectedUserAccount.Expires Is Nothing OrElse SelectedUserAccount.Expires <= DateTime.Now)))
         End Get
     End Property
@@ -120,7 +120,7 @@ Partial Public Class DatabaseManagerViewModel
     Public ReadOnly Property Refresh_Visible As Boolean
         Get
             Return SelectedUserAccount IsNot Nothing AndAlso
-                SelectedUserAccount.AccountType <> UserAccountViewModel.AccountTypeEnum.Standard_Account AndAlso
+                SelectedUserAccount.AccountType <> UserAccountModel.AccountTypeEnum.Zendevio AndAlso
                 SelectedUserAccount.Expires IsNot Nothing
         End Get
     End Property
@@ -134,9 +134,9 @@ Partial Public Class DatabaseManagerViewModel
     Public ReadOnly Property Logout_Visible As Boolean
         Get
             Return SelectedUserAccount IsNot Nothing AndAlso
-                ((SelectedUserAccount.AccountType = UserAccountViewModel.AccountTypeEnum.Standard_Account AndAlso
+                ((SelectedUserAccount.AccountType = UserAccountModel.AccountTypeEnum.Zendevio AndAlso
                   XperiosViewModel.ConsoleViewModel.LoggedIn) OrElse
-                 (SelectedUserAccount.AccountType <> UserAccountViewModel.AccountTypeEnum.Standard_Account AndAlso
+                 (SelectedUserAccount.AccountType <> UserAccountModel.AccountTypeEnum.Zendevio AndAlso
                   SelectedUserAccount.Expires IsNot Nothing AndAlso SelectedUserAccount.Expires > DateTime.Now))
         End Get
     End Property
@@ -153,7 +153,7 @@ Partial Public Class DatabaseManagerViewModel
     Public ReadOnly Property RemoveAccount_Visible As Boolean
         Get
             Return SelectedUserAccount IsNot Nothing AndAlso
-                SelectedUserAccount.AccountType <> UserAccountViewModel.AccountTypeEnum.Standard_Account
+                SelectedUserAccount.AccountType <> UserAccountModel.AccountTypeEnum.Zendevio
         End Get
     End Property
 

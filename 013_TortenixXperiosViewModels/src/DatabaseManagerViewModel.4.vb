@@ -181,10 +181,10 @@ Partial Public Class DatabaseManagerViewModel
 				Await CancelDatabaseAsync
 			Case Else
 				Dim dstr As Integer = 0
-				' A numeric Param is matched against favourite connection strings. With no match,
+				' A numeric Param is matched against favourite connections' customer numbers. With no match,
 				' SelectedDataConnection becomes Nothing before the open is tried.
 				If Integer.TryParse(Param, dstr) Then
-					SelectedDataConnection = FavoriteDatabaseConnections.Where(Function(itm) itm.ConnectionString = Param).FirstOrDefault
+					SelectedDataConnection = FavoriteDatabaseConnections.Where(Function(itm) itm.CustomerNo = dstr).FirstOrDefault
 					Await OpenDatabaseAsync
 				End If
 		End Select

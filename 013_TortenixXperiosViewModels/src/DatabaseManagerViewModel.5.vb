@@ -39,10 +39,10 @@ Partial Public Class DatabaseManagerViewModel
         ' opened.
         SQLitePCL.Batteries_V2.Init()
 
-        Tortenix.Xperios.DataProxy.LocalDatabase.LocalDatabasePath = Bootstrapper.PlatformHelper.ApplicationDataFolder("Xperios", DataProxy.ProxyHelper.DataMgrInstance = Core.DataEnums.DataMgrInstanceEnum.V1_API)
+        LocalDatabase.LocalDatabasePath = Bootstrapper.PlatformHelper.ApplicationDataFolder("Xperios", ProxyHelper.DataMgrInstance = Core.DataEnums.DataMgrInstanceEnum.V1_API)
 
         Try
-            Dim _DirectoryInfo As System.IO.DirectoryInfo = New System.IO.DirectoryInfo(Tortenix.Xperios.DataProxy.LocalDatabase.LocalDatabasePath)
+            Dim _DirectoryInfo As System.IO.DirectoryInfo = New System.IO.DirectoryInfo(LocalDatabase.LocalDatabasePath)
 
             If _DirectoryInfo.Exists Then
                 Dim _FileInfoArr As System.IO.FileInfo() = _DirectoryInfo.GetFiles("TortenixLocal*.sync", IO.SearchOption.TopDirectoryOnly)
@@ -128,9 +128,9 @@ Partial Public Class DatabaseManagerViewModel
 
             XperiosViewModel.CurrentCustomerModel = _CustomerListReplyContext.ModelList(0)
 
-            ' Status is a bit set. Any customer with the InTest bit set is refused as under
+            ' Status is a bit set. Any customer with the MaintenanceMode bit set is refused as under
             ' maintenance.
-            If (XperiosViewModel.CurrentCustomerModel.Status And CustomerStatusEnum.InTest) <> 0 Then
+            If (XperiosViewModel.CurrentCustomerModel.Status And CustomerModel.StatusEnum.MaintenanceMode) <> 0 Then
                 _Context.SetError("System Message", "Please Note we are currently carrying out some maintenance On this database And it Is currently offline.  We will update you sortly once this process has been completed. ", "")
                 Return _Context
             End If

@@ -141,7 +141,7 @@ Partial Public Class DatabaseManagerViewModel
         Return True
     End Function
 
-    Private Async Function RegisterLanguageAsync(SelectedLanguage As Language) As Task
+    Private Async Function RegisterLanguageAsync(SelectedLanguage As Culture.Language) As Task
 
         Using LanguageProxy = New LanguageProxy
             ' Single quotes are doubled so the name stays inside the filter's string literal.

@@ -341,11 +341,11 @@ FinishProcess:
 
             Dim SyncCallback As Action(Of Integer) =
                 Sub(ByVal Value As Integer)
-                    ConsoleViewModel.InitialTableSyncComplete()
+                    XperiosViewModel.ConsoleViewModel.SyncUploadProgress = Value
                 End Sub
             XperiosViewModel.ConsoleViewModel.DatabaseIsOpen = False
             Await LocalDatabase.CloseConnections
-            ServerReply = Await LocalDatabase.UploadSyncDatabaseAsync(XperiosViewModel.CurrentCustomerModel.CustomerNo, ZendevioContactViewModel.ZendevioID, SyncCallback)
+            ServerReply = Await LocalDatabase.UploadSyncDatabaseAsync(XperiosViewModel.CurrentCustomerModel.CustomerNo, XperiosViewModel.ZendevioContactViewModel.ZendevioID, SyncCallback, Sub() LocalDatabase.SyncInProgress = False)
             XperiosViewModel.ConsoleViewModel.ShowSyncUploadProgress = False
             XperiosViewModel.ConsoleViewModel.DatabaseIsOpen = True
         End If

@@ -133,8 +133,8 @@ Partial Public Class DatabaseManagerViewModel
             'If the Active Menu is Tasks then update the button info
             If XperiosViewModel.ConsoleViewModel.CurrentSelectedMainMenuItem IsNot Nothing AndAlso XperiosViewModel.ConsoleViewModel.CurrentSelectedMainMenuItem.ItemKey = "Tasks_Band" Then
 
-                ' Sub-buttons are matched on the runtime class name of each task collection.
-                Dim lToolBarButton As ToolBarItem = XperiosViewModel.ConsoleViewModel.CurrentMenuSubItems.Where(Function(X) X.ViewModelTypeName = lTaskType.GetType.Name).FirstOrDefault
+                ' Sub-buttons are matched on the task type of each task collection.
+                Dim lToolBarButton As ToolBarItem = XperiosViewModel.ConsoleViewModel.CurrentMenuSubItems.Where(Function(X) X.ToolBarItemKey = lTaskType.TaskType).FirstOrDefault
 
                 If lToolBarButton IsNot Nothing Then
 

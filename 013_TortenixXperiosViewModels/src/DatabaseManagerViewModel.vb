@@ -267,7 +267,7 @@ Partial Public Class DatabaseManagerViewModel
             ' each time. A reference kept by a binding therefore changes under it when the getter
             ' runs again. The order follows ZendevioSupportedLanguageList.
             m_LanguageList.Clear()
-            For Each item As Language In ZendevioSupportedLanguageList
+            For Each item As Culture.Language In Culture.ZendevioSupportedLanguageList
                 m_LanguageList.Add(item.LanguageNativeName)
             Next
 
@@ -276,18 +276,18 @@ Partial Public Class DatabaseManagerViewModel
     End Property
 
 
-    Public Property LanguageName As Language
+    Public Property LanguageName As Culture.Language
         Get
             Return m_LanguageName
         End Get
-        Set(value As Language)
-            If ChangePropertyValue(Of Language)(m_LanguageName, value,
+        Set(value As Culture.Language)
+            If ChangePropertyValue(Of Culture.Language)(m_LanguageName, value,
             "") Then
                 RaisePropertyChanged("LanguageName")
             End If
         End Set
     End Property
-    Private m_LanguageName As Language
+    Private m_LanguageName As Culture.Language
     Private LanguageID As Guid
 
     Public Property SelectedLanguage As String
@@ -303,7 +303,7 @@ Partial Public Class DatabaseManagerViewModel
                 ' match leaves LanguageName as Nothing, and reading Language2Code below then
                 ' throws NullReferenceException. Only names taken from LanguageList should be
                 ' assigned.
-                LanguageName = (From item As Language In ZendevioSupportedLanguageList
+                LanguageName = (From item As Culture.Language In Culture.ZendevioSupportedLanguageList
                         Where item.LanguageNativeName = SelectedLanguage).FirstOrDefault
 
                 ' This is raised unconditionally, so listeners get it even when the lookup returns

@@ -88,10 +88,10 @@ Public Class Diary_SelectActivityPlansInWeekByTeacherViewModelCollection
         ' Runs only after a successful reply, so a failure keeps the current items.
         Me.VmList.Clear()
 
-        For Each MS In ServerReply.ModelList
+        For Each MSModel In ServerReply.ModelList
             ' Each item joins VmList through its constructor. Loads are awaited in sequence, one
             ' item at a time.
-            Dim VM As Diary_SelectActivityPlansInWeekByTeacherViewModel = New Diary_SelectActivityPlansInWeekByTeacherViewModel(Me, True) With {.ItemModel = MS}
+            Dim VM As Diary_SelectActivityPlansInWeekByTeacherViewModel = New Diary_SelectActivityPlansInWeekByTeacherViewModel(Me, True) With {.ItemModel = MSModel}
             Await VM.InitialiseDataloadAsync
         Next
 

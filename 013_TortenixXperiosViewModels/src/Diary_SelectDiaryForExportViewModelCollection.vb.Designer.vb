@@ -8,8 +8,9 @@ Partial Public Class Diary_SelectDiaryForExportViewModelCollection
 
 	Public Async Function GetItemsAsync(Owner As Guid) As Task(Of ServerModelListReplyContext(Of Diary_SelectDiaryForExportModel))
 
-		GetItemsAsync = Await New DiaryProxy(UseMaster, False).SelectDiaryForExportAsync(Owner)
-		Await LoadListAsync(GetItemsAsync)
+		Dim ServerReply = Await New DiaryProxy(UseMaster, False).SelectDiaryForExportAsync(Owner)
+		Await LoadListAsync(ServerReply)
+		Return ServerReply
 
 	End Function
 

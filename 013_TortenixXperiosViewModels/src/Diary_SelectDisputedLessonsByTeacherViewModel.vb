@@ -94,8 +94,8 @@ Public Class Diary_SelectDisputedLessonsByTeacherViewModel
         End Set
     End Property
 
-    <VSEditor(TableName:="tblActivityPlan",
-      FieldName:="ActivityPlanDsc", MaxLength:=100)>
+    <VSEditor("tblActivityPlan",
+      "ActivityPlanDsc", MaxLength:=100)>
     Public Property ActivityPlanDsc As String
         Get
             If Bootstrapper.IsDesignMode Then Return "(ActivityPlanDsc Value)"
@@ -161,7 +161,7 @@ Public Class Diary_SelectDisputedLessonsByTeacherViewModel
         End Get
     End Property
 
-    <VSEditor(TableName:="tblContact", FieldName:="AssociationContact")>
+    <VSEditor("tblContact", "AssociationContact")>
     Public Property AssociationContact As Guid
         Get
             'KEEP THE IF bla else NOTHING structure, because the VM is referred to in the designer.
@@ -218,7 +218,7 @@ Public Class Diary_SelectDisputedLessonsByTeacherViewModel
         End Get
     End Property
 
-    <VSEditor(TableName:="", FieldName:="ContactID")>
+    <VSEditor("", "ContactID")>
     Public Property ContactID As Guid?
         Get
             'KEEP THE IF bla else NOTHING structure, because the VM is referred to in the designer.
@@ -315,7 +315,7 @@ Public Class Diary_SelectDisputedLessonsByTeacherViewModel
             Return Result
         End Get
     End Property
-    <VSEditor(TableName:="tblDiary", FieldName:="CustomerDisputed")>
+    <VSEditor("tblDiary", "CustomerDisputed")>
     Public Property CustomerDisputed As Date?
         Get
             'KEEP THE IF bla else NOTHING structure, because the VM is referred to in the designer.
@@ -398,8 +398,8 @@ Public Class Diary_SelectDisputedLessonsByTeacherViewModel
         End Get
     End Property
 
-    <VSEditor(TableName:="tblDiary",
-      FieldName:="CustomerDisputedReason", MaxLength:=1000)>
+    <VSEditor("tblDiary",
+      "CustomerDisputedReason", MaxLength:=1000)>
     Public Property CustomerDisputedReason As String
         Get
             If Bootstrapper.IsDesignMode Then Return "(CustomerDisputedReason Value)"
@@ -452,8 +452,8 @@ Public Class Diary_SelectDisputedLessonsByTeacherViewModel
         End Get
     End Property
 
-    <VSEditor(TableName:="tblContact",
-      FieldName:="Email", MaxLength:=100)>
+    <VSEditor("tblContact",
+      "Email", MaxLength:=100)>
     Public Property Email As String
         Get
             If Bootstrapper.IsDesignMode Then Return "(Email Value)"
@@ -503,8 +503,8 @@ Public Class Diary_SelectDisputedLessonsByTeacherViewModel
         End Get
     End Property
 
-    <VSEditor(TableName:="tblContact",
-      FieldName:="FirstName", MaxLength:=30)>
+    <VSEditor("tblContact",
+      "FirstName", MaxLength:=30)>
     Public Property FirstName As String
         Get
             If Bootstrapper.IsDesignMode Then Return "(FirstName Value)"
@@ -554,8 +554,8 @@ Public Class Diary_SelectDisputedLessonsByTeacherViewModel
         End Get
     End Property
 
-    <VSEditor(TableName:="tblContact",
-      FieldName:="LastName", MaxLength:=30)>
+    <VSEditor("tblContact",
+      "LastName", MaxLength:=30)>
     Public Property LastName As String
         Get
             If Bootstrapper.IsDesignMode Then Return "(LastName Value)"
@@ -621,7 +621,7 @@ Public Class Diary_SelectDisputedLessonsByTeacherViewModel
             Return Result
         End Get
     End Property
-    <VSEditor(TableName:="tblDiary", FieldName:="StartDateTime")>
+    <VSEditor("tblDiary", "StartDateTime")>
     Public Property StartDateTime As Date
         Get
             'KEEP THE IF bla else NOTHING structure, because the VM is referred to in the designer.
@@ -685,7 +685,7 @@ Public Class Diary_SelectDisputedLessonsByTeacherViewModel
     End Property
 
 
-    <VSEditor(TableName:="tblDiary", FieldName:="TeacherDiaryID")>
+    <VSEditor("tblDiary", "TeacherDiaryID")>
     Public Property TeacherDiaryID As Guid
         Get
             'KEEP THE IF bla else NOTHING structure, because the VM is referred to in the designer.
@@ -742,7 +742,7 @@ Public Class Diary_SelectDisputedLessonsByTeacherViewModel
     End Property
 
 
-    <VSEditor(TableName:="tblDiary", FieldName:="VenueDiaryID")>
+    <VSEditor("tblDiary", "VenueDiaryID")>
     Public Property VenueDiaryID As Guid
         Get
             'KEEP THE IF bla else NOTHING structure, because the VM is referred to in the designer.
@@ -796,8 +796,8 @@ Public Class Diary_SelectDisputedLessonsByTeacherViewModel
         End Get
     End Property
 
-    <VSEditor(TableName:="tblContact",
-      FieldName:="VenueName", MaxLength:=100)>
+    <VSEditor("tblContact",
+      "VenueName", MaxLength:=100)>
     Public Property VenueName As String
         Get
             ' The design-time placeholder text names ContactName, not VenueName.

@@ -56,7 +56,7 @@ Public Class Diary_SelectPupilRecordsByDateViewModelCollection
                 ' The English text is the default passed to the language lookup. The value is
                 ' rebuilt on every read and never cached, so a changed user label or language
                 ' shows on the next binding refresh.
-                ColLabel = XperiosLanguage.GetLanguageString("AcademicYear", "Academic Year", )
+                ColLabel = XperiosLanguage.GetLanguageString("AcademicYear", "Academic Year")
             End If
             Return ColLabel
         End Get
@@ -66,7 +66,7 @@ Public Class Diary_SelectPupilRecordsByDateViewModelCollection
         Get
             Dim ColLabel = ""
             If Not UserGetLabelDsc("AcademicYearTerm", ColLabel) Then
-                ColLabel = XperiosLanguage.GetLanguageString("AcademicYearTerm", "Academic Year Term", )
+                ColLabel = XperiosLanguage.GetLanguageString("AcademicYearTerm", "Academic Year Term")
             End If
             Return ColLabel
         End Get
@@ -76,7 +76,7 @@ Public Class Diary_SelectPupilRecordsByDateViewModelCollection
         Get
             Dim ColLabel = ""
             If Not UserGetLabelDsc("ActivityPlanYear", ColLabel) Then
-                ColLabel = XperiosLanguage.GetLanguageString("ActivityPlanYear", "Activity Plan Year", )
+                ColLabel = XperiosLanguage.GetLanguageString("ActivityPlanYear", "Activity Plan Year")
             End If
             Return ColLabel
         End Get
@@ -86,7 +86,7 @@ Public Class Diary_SelectPupilRecordsByDateViewModelCollection
         Get
             Dim ColLabel = ""
             If Not UserGetLabelDsc("ActivityRateDuration", ColLabel) Then
-                ColLabel = XperiosLanguage.GetLanguageString("ActivityRateDuration", "Activity Rate Duration", )
+                ColLabel = XperiosLanguage.GetLanguageString("ActivityRateDuration", "Activity Rate Duration")
             End If
             Return ColLabel
         End Get
@@ -96,7 +96,7 @@ Public Class Diary_SelectPupilRecordsByDateViewModelCollection
         Get
             Dim ColLabel = ""
             If Not UserGetLabelDsc("AdhocPayment", ColLabel) Then
-                ColLabel = XperiosLanguage.GetLanguageString("AdhocPayment", "Adhoc Payment", )
+                ColLabel = XperiosLanguage.GetLanguageString("AdhocPayment", "Adhoc Payment")
             End If
             Return ColLabel
         End Get
@@ -106,7 +106,7 @@ Public Class Diary_SelectPupilRecordsByDateViewModelCollection
         Get
             Dim ColLabel = ""
             If Not UserGetLabelDsc("AllDayEvent", ColLabel) Then
-                ColLabel = XperiosLanguage.GetLanguageString("AllDayEvent", "All Day Event", )
+                ColLabel = XperiosLanguage.GetLanguageString("AllDayEvent", "All Day Event")
             End If
             Return ColLabel
         End Get
@@ -116,7 +116,7 @@ Public Class Diary_SelectPupilRecordsByDateViewModelCollection
         Get
             Dim ColLabel = ""
             If Not UserGetLabelDsc("Assessment", ColLabel) Then
-                ColLabel = XperiosLanguage.GetLanguageString("Assessment", "Assessment", )
+                ColLabel = XperiosLanguage.GetLanguageString("Assessment", "Assessment")
             End If
             Return ColLabel
         End Get
@@ -126,7 +126,7 @@ Public Class Diary_SelectPupilRecordsByDateViewModelCollection
         Get
             Dim ColLabel = ""
             If Not UserGetLabelDsc("ContactCategory", ColLabel) Then
-                ColLabel = XperiosLanguage.GetLanguageString("ContactCategory", "Contact Category", )
+                ColLabel = XperiosLanguage.GetLanguageString("ContactCategory", "Contact Category")
             End If
             Return ColLabel
         End Get
@@ -136,7 +136,7 @@ Public Class Diary_SelectPupilRecordsByDateViewModelCollection
         Get
             Dim ColLabel = ""
             If Not UserGetLabelDsc("Cost", ColLabel) Then
-                ColLabel = XperiosLanguage.GetLanguageString("Cost", "Cost", )
+                ColLabel = XperiosLanguage.GetLanguageString("Cost", "Cost")
             End If
             Return ColLabel
         End Get
@@ -146,7 +146,7 @@ Public Class Diary_SelectPupilRecordsByDateViewModelCollection
         Get
             Dim ColLabel = ""
             If Not UserGetLabelDsc("Description", ColLabel) Then
-                ColLabel = XperiosLanguage.GetLanguageString("Description", "Description", )
+                ColLabel = XperiosLanguage.GetLanguageString("Description", "Description")
             End If
             Return ColLabel
         End Get
@@ -156,7 +156,7 @@ Public Class Diary_SelectPupilRecordsByDateViewModelCollection
         Get
             Dim ColLabel = ""
             If Not UserGetLabelDsc("DiaryEntryType", ColLabel) Then
-                ColLabel = XperiosLanguage.GetLanguageString("DiaryEntryType", "Diary Entry Type", )
+                ColLabel = XperiosLanguage.GetLanguageString("DiaryEntryType", "Diary Entry Type")
             End If
             Return ColLabel
         End Get
@@ -166,7 +166,7 @@ Public Class Diary_SelectPupilRecordsByDateViewModelCollection
         Get
             Dim ColLabel = ""
             If Not UserGetLabelDsc("DiaryID", ColLabel) Then
-                ColLabel = XperiosLanguage.GetLanguageString("DiaryID", "Diary ID", )
+                ColLabel = XperiosLanguage.GetLanguageString("DiaryID", "Diary ID")
             End If
             Return ColLabel
         End Get
@@ -176,7 +176,7 @@ Public Class Diary_SelectPupilRecordsByDateViewModelCollection
         Get
             Dim ColLabel = ""
             If Not UserGetLabelDsc("Duration", ColLabel) Then
-                ColLabel = XperiosLanguage.GetLanguageString("Duration", "Duration", )
+                ColLabel = XperiosLanguage.GetLanguageString("Duration", "Duration")
             End If
             Return ColLabel
         End Get
@@ -186,7 +186,7 @@ Public Class Diary_SelectPupilRecordsByDateViewModelCollection
         Get
             Dim ColLabel = ""
             If Not UserGetLabelDsc("FirstName", ColLabel) Then
-                ColLabel = XperiosLanguage.GetLanguageString("FirstName", "First Name", )
+                ColLabel = XperiosLanguage.GetLanguageString("FirstName", "First Name")
             End If
             Return ColLabel
         End Get
@@ -196,7 +196,7 @@ Public Class Diary_SelectPupilRecordsByDateViewModelCollection
         Get
             Dim ColLabel = ""
             If Not UserGetLabelDsc("LastName", ColLabel) Then
-                ColLabel = XperiosLanguage.GetLanguageString("LastName", "Last Name", )
+                ColLabel = XperiosLanguage.GetLanguageString("LastName", "Last Name")
             End If
             Return ColLabel
         End Get
@@ -206,7 +206,7 @@ Public Class Diary_SelectPupilRecordsByDateViewModelCollection
         Get
             Dim ColLabel = ""
             If Not UserGetLabelDsc("Location", ColLabel) Then
-                ColLabel = XperiosLanguage.GetLanguageString("Location", "Location", )
+                ColLabel = XperiosLanguage.GetLanguageString("Location", "Location")
             End If
             Return ColLabel
         End Get
@@ -216,7 +216,7 @@ Public Class Diary_SelectPupilRecordsByDateViewModelCollection
         Get
             Dim ColLabel = ""
             If Not UserGetLabelDsc("MadeUp", ColLabel) Then
-                ColLabel = XperiosLanguage.GetLanguageString("MadeUp", "Made Up", )
+                ColLabel = XperiosLanguage.GetLanguageString("MadeUp", "Made Up")
             End If
             Return ColLabel
         End Get
@@ -226,7 +226,7 @@ Public Class Diary_SelectPupilRecordsByDateViewModelCollection
         Get
             Dim ColLabel = ""
             If Not UserGetLabelDsc("Owner", ColLabel) Then
-                ColLabel = XperiosLanguage.GetLanguageString("Owner", "Owner", )
+                ColLabel = XperiosLanguage.GetLanguageString("Owner", "Owner")
             End If
             Return ColLabel
         End Get
@@ -236,7 +236,7 @@ Public Class Diary_SelectPupilRecordsByDateViewModelCollection
         Get
             Dim ColLabel = ""
             If Not UserGetLabelDsc("PaymentType", ColLabel) Then
-                ColLabel = XperiosLanguage.GetLanguageString("PaymentType", "Payment Type", )
+                ColLabel = XperiosLanguage.GetLanguageString("PaymentType", "Payment Type")
             End If
             Return ColLabel
         End Get
@@ -246,7 +246,7 @@ Public Class Diary_SelectPupilRecordsByDateViewModelCollection
         Get
             Dim ColLabel = ""
             If Not UserGetLabelDsc("PupilOffset", ColLabel) Then
-                ColLabel = XperiosLanguage.GetLanguageString("PupilOffset", "Pupil Offset", )
+                ColLabel = XperiosLanguage.GetLanguageString("PupilOffset", "Pupil Offset")
             End If
             Return ColLabel
         End Get
@@ -256,7 +256,7 @@ Public Class Diary_SelectPupilRecordsByDateViewModelCollection
         Get
             Dim ColLabel = ""
             If Not UserGetLabelDsc("RegisterKey", ColLabel) Then
-                ColLabel = XperiosLanguage.GetLanguageString("RegisterKey", "Register Key", )
+                ColLabel = XperiosLanguage.GetLanguageString("RegisterKey", "Register Key")
             End If
             Return ColLabel
         End Get
@@ -266,7 +266,7 @@ Public Class Diary_SelectPupilRecordsByDateViewModelCollection
         Get
             Dim ColLabel = ""
             If Not UserGetLabelDsc("Reminder", ColLabel) Then
-                ColLabel = XperiosLanguage.GetLanguageString("Reminder", "Reminder", )
+                ColLabel = XperiosLanguage.GetLanguageString("Reminder", "Reminder")
             End If
             Return ColLabel
         End Get
@@ -276,7 +276,7 @@ Public Class Diary_SelectPupilRecordsByDateViewModelCollection
         Get
             Dim ColLabel = ""
             If Not UserGetLabelDsc("ReminderMinutesBeforeStart", ColLabel) Then
-                ColLabel = XperiosLanguage.GetLanguageString("ReminderMinutesBeforeStart", "Reminder Minutes Before Start", )
+                ColLabel = XperiosLanguage.GetLanguageString("ReminderMinutesBeforeStart", "Reminder Minutes Before Start")
             End If
             Return ColLabel
         End Get
@@ -286,7 +286,7 @@ Public Class Diary_SelectPupilRecordsByDateViewModelCollection
         Get
             Dim ColLabel = ""
             If Not UserGetLabelDsc("SessionNo", ColLabel) Then
-                ColLabel = XperiosLanguage.GetLanguageString("SessionNo", "Session No", )
+                ColLabel = XperiosLanguage.GetLanguageString("SessionNo", "Session No")
             End If
             Return ColLabel
         End Get
@@ -296,7 +296,7 @@ Public Class Diary_SelectPupilRecordsByDateViewModelCollection
         Get
             Dim ColLabel = ""
             If Not UserGetLabelDsc("StartDateTime", ColLabel) Then
-                ColLabel = XperiosLanguage.GetLanguageString("StartDateTime", "Start Date Time", )
+                ColLabel = XperiosLanguage.GetLanguageString("StartDateTime", "Start Date Time")
             End If
             Return ColLabel
         End Get
@@ -306,7 +306,7 @@ Public Class Diary_SelectPupilRecordsByDateViewModelCollection
         Get
             Dim ColLabel = ""
             If Not UserGetLabelDsc("Subject", ColLabel) Then
-                ColLabel = XperiosLanguage.GetLanguageString("Subject", "Subject", )
+                ColLabel = XperiosLanguage.GetLanguageString("Subject", "Subject")
             End If
             Return ColLabel
         End Get
@@ -316,7 +316,7 @@ Public Class Diary_SelectPupilRecordsByDateViewModelCollection
         Get
             Dim ColLabel = ""
             If Not UserGetLabelDsc("SubLocation", ColLabel) Then
-                ColLabel = XperiosLanguage.GetLanguageString("SubLocation", "Sub Location", )
+                ColLabel = XperiosLanguage.GetLanguageString("SubLocation", "Sub Location")
             End If
             Return ColLabel
         End Get
@@ -326,7 +326,7 @@ Public Class Diary_SelectPupilRecordsByDateViewModelCollection
         Get
             Dim ColLabel = ""
             If Not UserGetLabelDsc("TaskResult", ColLabel) Then
-                ColLabel = XperiosLanguage.GetLanguageString("TaskResult", "Task Result", )
+                ColLabel = XperiosLanguage.GetLanguageString("TaskResult", "Task Result")
             End If
             Return ColLabel
         End Get
@@ -336,7 +336,7 @@ Public Class Diary_SelectPupilRecordsByDateViewModelCollection
         Get
             Dim ColLabel = ""
             If Not UserGetLabelDsc("TeachingGroup", ColLabel) Then
-                ColLabel = XperiosLanguage.GetLanguageString("TeachingGroup", "Teaching Group", )
+                ColLabel = XperiosLanguage.GetLanguageString("TeachingGroup", "Teaching Group")
             End If
             Return ColLabel
         End Get
@@ -346,7 +346,7 @@ Public Class Diary_SelectPupilRecordsByDateViewModelCollection
         Get
             Dim ColLabel = ""
             If Not UserGetLabelDsc("VenueRoom", ColLabel) Then
-                ColLabel = XperiosLanguage.GetLanguageString("VenueRoom", "Venue Room", )
+                ColLabel = XperiosLanguage.GetLanguageString("VenueRoom", "Venue Room")
             End If
             Return ColLabel
         End Get
@@ -356,7 +356,7 @@ Public Class Diary_SelectPupilRecordsByDateViewModelCollection
         Get
             Dim ColLabel = ""
             If Not UserGetLabelDsc("Virtual", ColLabel) Then
-                ColLabel = XperiosLanguage.GetLanguageString("Virtual", "Virtual", )
+                ColLabel = XperiosLanguage.GetLanguageString("Virtual", "Virtual")
             End If
             Return ColLabel
         End Get

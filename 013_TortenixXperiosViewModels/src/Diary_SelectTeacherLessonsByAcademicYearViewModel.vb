@@ -31,7 +31,7 @@ Partial Public Class Diary_SelectTeacherLessonsByAcademicYearViewModel
 
 #Region "ActivityPlan"
 
-    <VSEditor(ControlSource:="tblActivityPlan", DataField:="ActivityPlan")> Public Overloads Property ActivityPlan As System.Guid
+    <VSEditor("tblActivityPlan", "ActivityPlan")> Public Overloads Property ActivityPlan As System.Guid
         Get
             Dim ReturnValue As System.Guid
             ' Design mode always returns a fixed placeholder. Outside design mode with no model,
@@ -114,7 +114,7 @@ Partial Public Class Diary_SelectTeacherLessonsByAcademicYearViewModel
 
 #Region "ActivityPlanDsc"
 
-    <VSEditor(ControlSource:="tblActivityPlan", DataField:="ActivityPlanDsc", MaxLength:=100)> Public Overloads Property ActivityPlanDsc As String
+    <VSEditor("tblActivityPlan", "ActivityPlanDsc", MaxLength:=100)> Public Overloads Property ActivityPlanDsc As String
         Get
             Dim ReturnValue As String
             ' With no model outside design mode, the getter returns Nothing.
@@ -188,7 +188,7 @@ Partial Public Class Diary_SelectTeacherLessonsByAcademicYearViewModel
 
 #Region "ActivityPlanYear"
 
-    <VSEditor(ControlSource:="tblActivityPlanYear", DataField:="ActivityPlanYear")> Public Overloads Property ActivityPlanYear As System.Guid
+    <VSEditor("tblActivityPlanYear", "ActivityPlanYear")> Public Overloads Property ActivityPlanYear As System.Guid
         Get
             Dim ReturnValue As System.Guid
             If Bootstrapper.IsDesignMode = True Then
@@ -262,7 +262,7 @@ Partial Public Class Diary_SelectTeacherLessonsByAcademicYearViewModel
         End Get
     End Property
 
-    <VSEditor(ControlSource:="tblDiary", DataField:="StartDateTime")> Public Overloads Property StartDateTime As DateTime
+    <VSEditor("tblDiary", "StartDateTime")> Public Overloads Property StartDateTime As DateTime
         Get
             Dim ReturnValue As System.DateTime
             If Bootstrapper.IsDesignMode = True Then
@@ -337,7 +337,7 @@ Partial Public Class Diary_SelectTeacherLessonsByAcademicYearViewModel
 
 #Region "ContactID"
 
-    <VSEditor(ControlSource:="tblContact", DataField:="VenueID")> Public Overloads Property VenueID As System.Guid
+    <VSEditor("tblContact", "VenueID")> Public Overloads Property VenueID As System.Guid
         Get
             Dim ReturnValue As System.Guid
             If Bootstrapper.IsDesignMode = True Then
@@ -401,7 +401,7 @@ Partial Public Class Diary_SelectTeacherLessonsByAcademicYearViewModel
 
 #Region "ContactName"
 
-    <VSEditor(ControlSource:="tblContact", DataField:="VenueName", MaxLength:=100)> Public Overloads Property VenueName As String
+    <VSEditor("tblContact", "VenueName", MaxLength:=100)> Public Overloads Property VenueName As String
         Get
             Dim ReturnValue As String
             If Bootstrapper.IsDesignMode = True Then

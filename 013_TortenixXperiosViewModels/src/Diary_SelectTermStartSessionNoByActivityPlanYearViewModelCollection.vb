@@ -59,7 +59,7 @@ Public Class Diary_SelectTermStartSessionNoByActivityPlanYearViewModelCollection
         ' The reply is returned even on failure, so callers must check Success themselves.
         Dim ServerReply As ServerModelListReplyContext(Of Diary_SelectTermStartSessionNoByActivityPlanYearModel) = Await (New DiaryProxy(UseMaster, False)).SelectTermStartSessionNoByActivityPlanYearAsync(ActivityPlanYear)
         Await LoadListAsync(ServerReply)
-        GetItemsAsync = ServerReply
+        Return ServerReply
     End Function
 
     Private Async Function LoadListAsync(ServerReply As ServerModelListReplyContext(Of Diary_SelectTermStartSessionNoByActivityPlanYearModel)) As Task

@@ -20,7 +20,7 @@ Partial Public Class EventViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' The emptiness test applies only in form view. Every other view mode
                     ' shows the field even when it is blank.
-                    If Me.ViewMode() = RecordCardBaseViewModel.ViewModes.Form Then
+                    If Me.ViewMode() = ViewModeEnum.Form Then
                         ' In Visual Basic a comparison with "" also matches Nothing. The
                         ' description is therefore hidden in form view both when it is blank
                         ' and when the value is Nothing.
@@ -104,7 +104,7 @@ Partial Public Class EventViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode() = RecordCardBaseViewModel.ViewModes.Form Then
+                    If Me.ViewMode() = ViewModeEnum.Form Then
                         ' When ActivityLevel_ActivityLevelLK is Nothing, the ?. read returns
                         ' Nothing, which this comparison treats as empty. A record with no
                         ' activity level linked hides the field in form view.
@@ -174,7 +174,7 @@ Partial Public Class EventViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode() = RecordCardBaseViewModel.ViewModes.Form Then
+                    If Me.ViewMode() = ViewModeEnum.Form Then
                         If Me.ActivitySection_ActivitySectionDsc = "" Then
                             Return False
                         Else
@@ -212,7 +212,7 @@ Partial Public Class EventViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode() = RecordCardBaseViewModel.ViewModes.Form Then
+                    If Me.ViewMode() = ViewModeEnum.Form Then
                         ' A narrative made up only of spaces is not equal to "", so it still
                         ' counts as filled and stays visible in form view.
                         If Me.ActivitySection_ActivitySectionNarrative = "" Then
@@ -288,7 +288,7 @@ Partial Public Class EventViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode() = RecordCardBaseViewModel.ViewModes.Form Then
+                    If Me.ViewMode() = ViewModeEnum.Form Then
                         ' Name, email, phone and address fields use the same rule: blank or
                         ' Nothing hides the field in form view only.
                         If Me.CentreID_ContactName = "" Then
@@ -330,7 +330,7 @@ Partial Public Class EventViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode() = RecordCardBaseViewModel.ViewModes.Form Then
+                    If Me.ViewMode() = ViewModeEnum.Form Then
                         ' Guid? fields are tested with Is Nothing instead of "". Only a
                         ' missing centre lookup or a missing value hides them, and any Guid
                         ' that is present counts as filled.
@@ -371,7 +371,7 @@ Partial Public Class EventViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode() = RecordCardBaseViewModel.ViewModes.Form Then
+                    If Me.ViewMode() = ViewModeEnum.Form Then
                         ' As with Area, only Nothing hides the manager in form view. There is
                         ' no separate check for an empty identifier.
                         If Me.CentreID_Manager Is Nothing Then
@@ -411,7 +411,7 @@ Partial Public Class EventViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode() = RecordCardBaseViewModel.ViewModes.Form Then
+                    If Me.ViewMode() = ViewModeEnum.Form Then
                         ' Email and WorkEmail are tested separately, so either one can show
                         ' while the other is hidden.
                         If Me.CentreID_Email = "" Then
@@ -451,7 +451,7 @@ Partial Public Class EventViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode() = RecordCardBaseViewModel.ViewModes.Form Then
+                    If Me.ViewMode() = ViewModeEnum.Form Then
                         If Me.CentreID_WorkEmail = "" Then
                             Return False
                         Else
@@ -489,7 +489,7 @@ Partial Public Class EventViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode() = RecordCardBaseViewModel.ViewModes.Form Then
+                    If Me.ViewMode() = ViewModeEnum.Form Then
                         If Me.CentreID_Mobile1 = "" Then
                             Return False
                         Else
@@ -527,7 +527,7 @@ Partial Public Class EventViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode() = RecordCardBaseViewModel.ViewModes.Form Then
+                    If Me.ViewMode() = ViewModeEnum.Form Then
                         ' Each address line is judged on its own. A blank first line with a
                         ' filled second line shows only the second line in form view.
                         If Me.CentreID_AddressLine1 = "" Then
@@ -567,7 +567,7 @@ Partial Public Class EventViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode() = RecordCardBaseViewModel.ViewModes.Form Then
+                    If Me.ViewMode() = ViewModeEnum.Form Then
                         If Me.CentreID_AddressLine2 = "" Then
                             Return False
                         Else
@@ -605,7 +605,7 @@ Partial Public Class EventViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode() = RecordCardBaseViewModel.ViewModes.Form Then
+                    If Me.ViewMode() = ViewModeEnum.Form Then
                         If Me.CentreID_Town = "" Then
                             Return False
                         Else
@@ -643,7 +643,7 @@ Partial Public Class EventViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode() = RecordCardBaseViewModel.ViewModes.Form Then
+                    If Me.ViewMode() = ViewModeEnum.Form Then
                         If Me.CentreID_County = "" Then
                             Return False
                         Else
@@ -681,7 +681,7 @@ Partial Public Class EventViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode() = RecordCardBaseViewModel.ViewModes.Form Then
+                    If Me.ViewMode() = ViewModeEnum.Form Then
                         If Me.CentreID_PostCode = "" Then
                             Return False
                         Else
@@ -750,7 +750,7 @@ Partial Public Class EventViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode() = RecordCardBaseViewModel.ViewModes.Form Then
+                    If Me.ViewMode() = ViewModeEnum.Form Then
                         ' A blank description hides only this field. The reference and type
                         ' are judged on their own values.
                         If Me.LedgerCode_LedgerCodeDsc = "" Then
@@ -794,7 +794,7 @@ Partial Public Class EventViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode() = RecordCardBaseViewModel.ViewModes.Form Then
+                    If Me.ViewMode() = ViewModeEnum.Form Then
                         If Me.LedgerCode_LedgerCodeRef = "" Then
                             Return False
                         Else
@@ -865,7 +865,7 @@ Partial Public Class EventViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode() = RecordCardBaseViewModel.ViewModes.Form Then
+                    If Me.ViewMode() = ViewModeEnum.Form Then
                         ' Zero counts as empty here, so a record with no linked ledger code
                         ' hides the type in form view. Any non-zero code stays visible,
                         ' including codes that have no name in the formatted text.

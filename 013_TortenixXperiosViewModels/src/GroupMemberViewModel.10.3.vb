@@ -12,27 +12,7 @@ Partial Public Class GroupMemberViewModel
 
 
 
-    Public Sub New(ByVal ParentCollection As XperiosListViewModels,
-            ByVal Attach As Boolean,
-            ByVal ItemModel As IBaseModel,
-            Optional LKViewModel As ILKBaseViewModel = Nothing,
-            Optional ComplexViewModel As Boolean = True)
-        ' All members are assigned before InitialiseViewModel, the last step, so initialisation
-        ' sees the parent collection, item model, lookup view model and flags.
-        MyBase.New()
-        m_MembershipIsExpanded = True
-        Me.ParentListCollection = ParentCollection
-        Me.ItemModelBase = ItemModel
-        Me.LKViewModel = LKViewModel
-        Me.Attached = Attach
-        Me.ComplexViewModel = ComplexViewModel
-        ' An attached view model registers itself in the parent's list during construction, before
-        ' initialisation has run.
-        If Attach Then Me.ParentCollection.VmList.Add(Me)
-        ItemTypeDsc = "GroupMembers"
-        Me.InitialiseViewModel()
 
-    End Sub
 
 
 

@@ -32,7 +32,7 @@ Partial Public Class GroupMemberViewModel
     Case TortenixCoreEnums.CheckVisibilityEnum.Show
      Return True
     Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-     If ViewMode <> UpdateableViewModel.ViewModelModeEnum.Normal Then
+     If ViewMode <> ViewModeEnum.Normal Then
       Return True
      Else
       ' In VB a Nothing string compares equal to "", so when no invoice line is linked this field
@@ -129,7 +129,7 @@ Partial Public Class GroupMemberViewModel
     Case TortenixCoreEnums.CheckVisibilityEnum.Show
      Return True
     Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-     If ViewMode <> UpdateableViewModel.ViewModelModeEnum.Normal Then
+     If ViewMode <> ViewModeEnum.Normal Then
       Return True
      Else
       ' This is an exact Single comparison, so only a stored value of exactly 0 hides the field;
@@ -184,7 +184,7 @@ Partial Public Class GroupMemberViewModel
     Case TortenixCoreEnums.CheckVisibilityEnum.Show
      Return True
     Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-     If ViewMode <> UpdateableViewModel.ViewModelModeEnum.Normal Then
+     If ViewMode <> ViewModeEnum.Normal Then
       Return True
      Else
       If Term6InvoiceLineID_MultiDiscountType = "" Then
@@ -239,7 +239,7 @@ Partial Public Class GroupMemberViewModel
     Case TortenixCoreEnums.CheckVisibilityEnum.Show
      Return True
     Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-     If ViewMode <> UpdateableViewModel.ViewModelModeEnum.Normal Then
+     If ViewMode <> ViewModeEnum.Normal Then
       Return True
      Else
       If Term6InvoiceLineID_MultiDiscountValue = 0 Then
@@ -309,7 +309,7 @@ Partial Public Class GroupMemberViewModel
     Case TortenixCoreEnums.CheckVisibilityEnum.Show
      Return True
     Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-     If ViewMode <> UpdateableViewModel.ViewModelModeEnum.Normal Then
+     If ViewMode <> ViewModeEnum.Normal Then
       Return True
      Else
       If Term6InvoiceLineID_UnitCharge = 0 Then

@@ -12,7 +12,7 @@ Partial Public Class GroupMemberViewModel
     ''' settings by the value property's name as a string. Renaming a value property therefore means
     ''' renaming those string keys too, or the user overrides stop matching.
     ''' </summary>
-    <VSEditor(TableName:="tblDLInvoiceLine", ColumnName:="ActivityRate")>
+    <VSEditor("tblDLInvoiceLine", "ActivityRate")>
     Public ReadOnly Property Term6InvoiceLineID_ActivityRate() As Guid?
         Get
             ' In design mode the getter returns a placeholder before touching the lookup, so the
@@ -60,7 +60,7 @@ Partial Public Class GroupMemberViewModel
         End Get
     End Property
 
-    <VSEditor(TableName:="tblDLInvoiceLine", ColumnName:="PupilID")>
+    <VSEditor("tblDLInvoiceLine", "PupilID")>
     Public ReadOnly Property Term6InvoiceLineID_PupilID() As Guid?
         Get
             If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
@@ -96,7 +96,7 @@ Partial Public Class GroupMemberViewModel
         End Get
     End Property
 
-    <VSEditor(TableName:="tblDLInvoiceLine", ColumnName:="Reference", MaxLength:=100)>
+    <VSEditor("tblDLInvoiceLine", "Reference", MaxLength:=100)>
     Public ReadOnly Property Term6InvoiceLineID_Reference() As String
         Get
             ' The design-mode placeholder names the column, so a bound control in the designer
@@ -135,7 +135,7 @@ Partial Public Class GroupMemberViewModel
         End Get
     End Property
 
-    <VSEditor(TableName:="tblDLInvoiceLine", ColumnName:="CalculationDsc", MaxLength:=10000)>
+    <VSEditor("tblDLInvoiceLine", "CalculationDsc", MaxLength:=10000)>
     Public ReadOnly Property Term6InvoiceLineID_CalculationDsc() As String
         Get
             If Bootstrapper.IsDesignMode Then Return "(CalculationDsc Value)"
@@ -171,7 +171,7 @@ Partial Public Class GroupMemberViewModel
         End Get
     End Property
 
-    <VSEditor(TableName:="tblGroup", ColumnName:="GroupDsc", MaxLength:=100)>
+    <VSEditor("tblGroup", "GroupDsc", MaxLength:=100)>
     Public ReadOnly Property GroupID_GroupDsc() As String
         Get
             If Bootstrapper.IsDesignMode Then Return "(GroupDsc Value)"
@@ -208,7 +208,7 @@ Partial Public Class GroupMemberViewModel
         End Get
     End Property
 
-    <VSEditor(TableName:="tblGroup", ColumnName:="ServiceType")>
+    <VSEditor("tblGroup", "ServiceType")>
     Public ReadOnly Property GroupID_ServiceType() As Guid
         Get
             If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
@@ -245,7 +245,7 @@ Partial Public Class GroupMemberViewModel
         End Get
     End Property
 
-    <VSEditor(TableName:="tblGroup", ColumnName:="CentreID")>
+    <VSEditor("tblGroup", "CentreID")>
     Public ReadOnly Property GroupID_CentreID() As Guid
         Get
             If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
@@ -281,7 +281,7 @@ Partial Public Class GroupMemberViewModel
         End Get
     End Property
 
-    <VSEditor(TableName:="tblGroup", ColumnName:="Genre")>
+    <VSEditor("tblGroup", "Genre")>
     Public ReadOnly Property GroupID_Genre() As Guid?
         Get
             If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
@@ -317,7 +317,7 @@ Partial Public Class GroupMemberViewModel
         End Get
     End Property
 
-    <VSEditor(TableName:="tblGroup", ColumnName:="UsePart")>
+    <VSEditor("tblGroup", "UsePart")>
     Public ReadOnly Property GroupID_UsePart() As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return False
@@ -353,7 +353,7 @@ Partial Public Class GroupMemberViewModel
         End Get
     End Property
 
-    <VSEditor(TableName:="tblGroup", ColumnName:="UseMemberNo")>
+    <VSEditor("tblGroup", "UseMemberNo")>
     Public ReadOnly Property GroupID_UseMemberNo() As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return False
@@ -388,7 +388,7 @@ Partial Public Class GroupMemberViewModel
         End Get
     End Property
 
-    <VSEditor(TableName:="tblGroup", ColumnName:="ActivityRate")>
+    <VSEditor("tblGroup", "ActivityRate")>
     Public ReadOnly Property GroupID_ActivityRate() As Guid?
         Get
             If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
@@ -425,7 +425,7 @@ Partial Public Class GroupMemberViewModel
         End Get
     End Property
 
-    <VSEditor(TableName:="tblGroup", ColumnName:="VATCode")>
+    <VSEditor("tblGroup", "VATCode")>
     Public ReadOnly Property GroupID_VATCode() As Guid?
         Get
             If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
@@ -461,7 +461,7 @@ Partial Public Class GroupMemberViewModel
         End Get
     End Property
 
-    <VSEditor(TableName:="tblGroup", ColumnName:="GAEnabled")>
+    <VSEditor("tblGroup", "GAEnabled")>
     Public ReadOnly Property GroupID_GAEnabled() As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return False
@@ -496,7 +496,7 @@ Partial Public Class GroupMemberViewModel
         End Get
     End Property
 
-    <VSEditor(TableName:="tblGroup", ColumnName:="TeacherID")>
+    <VSEditor("tblGroup", "TeacherID")>
     Public ReadOnly Property GroupID_TeacherID() As Guid?
         Get
             If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
@@ -532,7 +532,7 @@ Partial Public Class GroupMemberViewModel
         End Get
     End Property
 
-    <VSEditor(TableName:="tblGroup", ColumnName:="Department")>
+    <VSEditor("tblGroup", "Department")>
     Public ReadOnly Property GroupID_Department() As Guid?
         Get
             If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
@@ -568,7 +568,7 @@ Partial Public Class GroupMemberViewModel
         End Get
     End Property
 
-    <VSEditor(TableName:="tblGroup", ColumnName:="LedgerCode")>
+    <VSEditor("tblGroup", "LedgerCode")>
     Public ReadOnly Property GroupID_LedgerCode() As Guid?
         Get
             If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
@@ -603,7 +603,7 @@ Partial Public Class GroupMemberViewModel
         End Get
     End Property
 
-    <VSEditor(TableName:="tblGroup", ColumnName:="ActivitySection")>
+    <VSEditor("tblGroup", "ActivitySection")>
     Public ReadOnly Property GroupID_ActivitySection() As Guid?
         Get
             If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
@@ -639,7 +639,7 @@ Partial Public Class GroupMemberViewModel
         End Get
     End Property
 
-    <VSEditor(TableName:="tblGroup", ColumnName:="ActivityLevel")>
+    <VSEditor("tblGroup", "ActivityLevel")>
     Public ReadOnly Property GroupID_ActivityLevel() As Guid?
         Get
             If Bootstrapper.IsDesignMode Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
@@ -674,7 +674,7 @@ Partial Public Class GroupMemberViewModel
         End Get
     End Property
 
-    <VSEditor(TableName:="tblGroup", ColumnName:="AgeFrom")>
+    <VSEditor("tblGroup", "AgeFrom")>
     Public ReadOnly Property GroupID_AgeFrom() As Byte
         Get
             ' AgeFrom and AgeTo both return 1 in design mode, so the designer shows a range whose
@@ -712,7 +712,7 @@ Partial Public Class GroupMemberViewModel
         End Get
     End Property
 
-    <VSEditor(TableName:="tblGroup", ColumnName:="AgeTo")>
+    <VSEditor("tblGroup", "AgeTo")>
     Public ReadOnly Property GroupID_AgeTo() As Byte
         Get
             If Bootstrapper.IsDesignMode Then Return 1
@@ -748,7 +748,7 @@ Partial Public Class GroupMemberViewModel
         End Get
     End Property
 
-    <VSEditor(TableName:="tblGroup", ColumnName:="FullDsc", MaxLength:=4000)>
+    <VSEditor("tblGroup", "FullDsc", MaxLength:=4000)>
     Public ReadOnly Property GroupID_FullDsc() As String
         Get
             If Bootstrapper.IsDesignMode Then Return "(FullDsc Value)"
@@ -783,7 +783,7 @@ Partial Public Class GroupMemberViewModel
         End Get
     End Property
 
-    <VSEditor(TableName:="tblGroup", ColumnName:="Audience", MaxLength:=4000)>
+    <VSEditor("tblGroup", "Audience", MaxLength:=4000)>
     Public ReadOnly Property GroupID_Audience() As String
         Get
             If Bootstrapper.IsDesignMode Then Return "(Audience Value)"

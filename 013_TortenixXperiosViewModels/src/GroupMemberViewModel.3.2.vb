@@ -113,25 +113,7 @@ Partial Public Class GroupMemberViewModel
             Return Txt
         End Get
     End Property
-    ''' <summary>
-    ''' The parent, model and lookup must be assigned before InitialiseViewModel runs.
-    ''' ParentCollection may be Nothing only when Attach is False, since attaching adds this view
-    ''' model to the parent's VmList.
-    ''' </summary>
-    Public Sub New(ParentCollection As GroupMembersViewModel, Attach As Boolean, ItemModel As IBaseModel, Optional ByVal LKViewModel As ILKBaseViewModel = Nothing, Optional ByVal ComplexViewModel As Boolean = False)
-        Me.ParentListCollection = ParentCollection
-        Me.ParentViewModel = ParentCollection?.ParentViewModel
-        Me.ItemModelBase = ItemModel
-        Me.LKViewModel = LKViewModel
-        Me.Attached = Attach
-        Me.ComplexViewModel = ComplexViewModel
-        If Attach = True Then
-            Me.ParentCollection.VmList.Add(Me)
-        End If
-        ' Set before InitialiseViewModel, which runs next.
-        ItemTypeDsc = "GroupMembers"
-        InitialiseViewModel()
-    End Sub
+
 
 
 

@@ -22,7 +22,7 @@ Partial Public Class GroupMemberViewModel
 
   Public Overrides Property InterestSource() As Guid?
     Get
-      If DesignMode Then Return New Guid("00000000-0000-0000-0000-000000000000")
+      If Bootstrapper.IsDesignMode Then Return New Guid("00000000-0000-0000-0000-000000000000")
       ' The value is read from ItemModel when present. Otherwise it is read by name from
       ' LKGroupMemberViewModel, and otherwise it is Nothing.
       If ItemModel IsNot Nothing Then
@@ -151,7 +151,7 @@ Partial Public Class GroupMemberViewModel
   <VSEditor("tblGroupMember", "InviteAuditionApplicant")>
   Public Property InviteAuditionApplicant() As Guid?
     Get
-      If DesignMode Then Return New Guid("00000000-0000-0000-0000-000000000000")
+      If Bootstrapper.IsDesignMode Then Return New Guid("00000000-0000-0000-0000-000000000000")
       If ItemModel IsNot Nothing Then
         If ItemModel.InviteAuditionApplicant.HasValue Then
           Return ItemModel.InviteAuditionApplicant
@@ -264,7 +264,7 @@ Partial Public Class GroupMemberViewModel
   <VSEditor("tblGroupMember", "InviteAuditionSent")>
   Public Property InviteAuditionSent() As Date?
     Get
-      If DesignMode Then Return CDate("01-Jan-2000")
+      If Bootstrapper.IsDesignMode Then Return CDate("01-Jan-2000")
       If ItemModel IsNot Nothing Then
         If ItemModel.InviteAuditionSent.HasValue Then
           Return ItemModel.InviteAuditionSent
@@ -362,7 +362,7 @@ Partial Public Class GroupMemberViewModel
 
   Public Overrides Property LeaveReason() As Guid?
     Get
-      If DesignMode Then Return New Guid("00000000-0000-0000-0000-000000000000")
+      If Bootstrapper.IsDesignMode Then Return New Guid("00000000-0000-0000-0000-000000000000")
       If ItemModel IsNot Nothing Then
         If ItemModel.LeaveReason.HasValue Then
           Return ItemModel.LeaveReason
@@ -468,7 +468,7 @@ Partial Public Class GroupMemberViewModel
 
   Public Overrides Property LeaveReasonInfo() As String
     Get
-      If DesignMode Then Return "(LeaveReasonInfo Value)"
+      If Bootstrapper.IsDesignMode Then Return "(LeaveReasonInfo Value)"
       If ItemModel IsNot Nothing Then
         Return ItemModel.LeaveReasonInfo
       ElseIf LKGroupMemberViewModel IsNot Nothing Then
@@ -558,7 +558,7 @@ Partial Public Class GroupMemberViewModel
 
   Public Overrides Property LeaveRequestDate() As Date?
     Get
-      If DesignMode Then Return CDate("01-Jan-2000")
+      If Bootstrapper.IsDesignMode Then Return CDate("01-Jan-2000")
       If ItemModel IsNot Nothing Then
         If ItemModel.LeaveRequestDate.HasValue Then
           Return ItemModel.LeaveRequestDate
@@ -660,7 +660,7 @@ Partial Public Class GroupMemberViewModel
 
   Public Overrides Property LeaveRequestInfo() As String
     Get
-      If DesignMode Then Return "(LeaveRequestInfo Value)"
+      If Bootstrapper.IsDesignMode Then Return "(LeaveRequestInfo Value)"
       If ItemModel IsNot Nothing Then
         Return ItemModel.LeaveRequestInfo
       ElseIf LKGroupMemberViewModel IsNot Nothing Then

@@ -12,7 +12,7 @@ Public Partial Class GroupMemberViewModel
 
 
 
-	<Core.VSEditorAttribute("tblPupil", "Archive")>
+	<Core.VSEditor("tblPupil", "Archive")>
 	Public ReadOnly Property PupilID_Archive As Boolean
 		Get
 			If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode = True Then Return False

@@ -133,7 +133,7 @@ Partial Public Class GroupMemberViewModel
 
 #Region "Init"
 
-    Public Sub New(ParentCollection As LabelWidthCollection, Attach As Boolean, ItemModel As IBaseModel,
+    Public Sub New(ParentCollection As PupilActivityViewModelCollection, Attach As Boolean, ItemModel As IBaseModel,
                    Optional LKViewModel As ILKBaseViewModel = Nothing, Optional ComplexViewModel As Boolean = False)
 
         ' Every field is set before the view model joins the collection and before

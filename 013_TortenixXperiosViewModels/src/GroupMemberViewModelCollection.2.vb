@@ -23,7 +23,7 @@ Partial Public Class GroupMemberViewModelCollection
                 ' This check runs only when appending. Members whose ModelId matches the lookup Id
                 ' are skipped. Each check scans the whole list, so 50 rows against 200 members
                 ' means up to 10,000 comparisons.
-                If (Not ClearList) AndAlso Me.VmList.Any(Function(x) x.ModelId = LkModel.Id) Then Continue For
+                If (Not ClearList) AndAlso Me.VmList.Any(Function(x) x.ActivityID = LkModel.Id) Then Continue For
 
                 Dim vm = New Tortenix.Xperios.ViewModels.GroupMemberViewModel(Me, True, Nothing, New LKGroupMemberViewModel With {.LKGroupMemberModel = LkModel}, False)
                 ' Members are initialised one at a time, and each is awaited before the next row
@@ -50,7 +50,7 @@ Partial Public Class GroupMemberViewModelCollection
             If Not LkModelList.Success Then Return LkModelList.ToServerReplyContext
 
             For Each LkModel In LkModelList.ModelList
-                If (Not ClearList) AndAlso Me.VmList.Any(Function(x) x.ModelId = LkModel.Id) Then Continue For
+                If (Not ClearList) AndAlso Me.VmList.Any(Function(x) x.ActivityID = LkModel.Id) Then Continue For
 
                 Dim vm = New Tortenix.Xperios.ViewModels.GroupMemberViewModel(Me, True, Nothing, New LKGroupMemberViewModel With {.LKGroupMemberModel = LkModel}, False)
                 Await vm.InitialiseDataloadAsync()
@@ -75,7 +75,7 @@ Partial Public Class GroupMemberViewModelCollection
             If Not LkModelList.Success Then Return LkModelList.ToServerReplyContext
 
             For Each LkModel In LkModelList.ModelList
-                If (Not ClearList) AndAlso Me.VmList.Any(Function(x) x.ModelId = LkModel.Id) Then Continue For
+                If (Not ClearList) AndAlso Me.VmList.Any(Function(x) x.ActivityID = LkModel.Id) Then Continue For
 
                 Dim vm = New Tortenix.Xperios.ViewModels.GroupMemberViewModel(Me, True, Nothing, New LKGroupMemberViewModel With {.LKGroupMemberModel = LkModel}, False)
                 Await vm.InitialiseDataloadAsync()
@@ -100,7 +100,7 @@ Partial Public Class GroupMemberViewModelCollection
             If Not LkModelList.Success Then Return LkModelList.ToServerReplyContext
 
             For Each LkModel In LkModelList.ModelList
-                If (Not ClearList) AndAlso Me.VmList.Any(Function(x) x.ModelId = LkModel.Id) Then Continue For
+                If (Not ClearList) AndAlso Me.VmList.Any(Function(x) x.ActivityID = LkModel.Id) Then Continue For
 
                 Dim vm = New Tortenix.Xperios.ViewModels.GroupMemberViewModel(Me, True, Nothing, New LKGroupMemberViewModel With {.LKGroupMemberModel = LkModel}, False)
                 Await vm.InitialiseDataloadAsync()

@@ -1,6 +1,7 @@
 Imports Tortenix.Xperios.Core
 
 Partial Public Class GroupMemberViewModelCollection
+    Inherits PupilActivityViewModelCollection
 
 #Region "Constructors"
     ''' <summary>

@@ -28,7 +28,7 @@ Partial Public Class GroupViewModel
                     Return True
 
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = RecordCardBaseViewModel.ViewModes.Data Then
+                    If ViewMode = ViewModeEnum.Data Then
                         ' VB's string = treats Nothing the same as "", so a missing value and an
                         ' empty one both hide the field here.
                         If TeacherID_TravelBase = "" Then
@@ -88,7 +88,7 @@ Partial Public Class GroupViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = RecordCardBaseViewModel.ViewModes.Data Then
+                    If ViewMode = ViewModeEnum.Data Then
                         ' Hidden in Data mode when the teacher has no area, which includes the
                         ' case where no teacher is linked at all.
                         If TeacherID_Area.HasValue = False Then Return False
@@ -135,7 +135,7 @@ Partial Public Class GroupViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = RecordCardBaseViewModel.ViewModes.Data Then
+                    If ViewMode = ViewModeEnum.Data Then
                         ' No faculty, or no teacher, hides the field in Data mode only.
                         If TeacherID_Faculty.HasValue = False Then Return False
                         Return True
@@ -179,7 +179,7 @@ Partial Public Class GroupViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = RecordCardBaseViewModel.ViewModes.Data Then
+                    If ViewMode = ViewModeEnum.Data Then
                         ' No line manager, or no teacher, hides the field in Data mode only.
                         If TeacherID_LineManager.HasValue = False Then Return False
                         Return True
@@ -225,7 +225,7 @@ Partial Public Class GroupViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = RecordCardBaseViewModel.ViewModes.Data Then
+                    If ViewMode = ViewModeEnum.Data Then
                         ' Nothing and "" both hide the qualification in Data mode.
                         If TeacherID_TeacherQualification = "" Then Return False
                         Return True
@@ -268,7 +268,7 @@ Partial Public Class GroupViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = RecordCardBaseViewModel.ViewModes.Data Then
+                    If ViewMode = ViewModeEnum.Data Then
                         ' Nothing and "" both hide the biography in Data mode.
                         If TeacherID_BioText = "" Then Return False
                         Return True
@@ -314,7 +314,7 @@ Partial Public Class GroupViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = RecordCardBaseViewModel.ViewModes.Data Then
+                    If ViewMode = ViewModeEnum.Data Then
                         ' Both branches show the field. A Boolean has no empty state, so only a
                         ' Hide from user code can remove it.
                         Return True
@@ -358,7 +358,7 @@ Partial Public Class GroupViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = RecordCardBaseViewModel.ViewModes.Data Then
+                    If ViewMode = ViewModeEnum.Data Then
                         ' Both branches show the field. Only a Hide from user code removes it,
                         ' whatever the flag's value.
                         Return True
@@ -420,7 +420,7 @@ Partial Public Class GroupViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = RecordCardBaseViewModel.ViewModes.Data Then
+                    If ViewMode = ViewModeEnum.Data Then
                         ' No check date, or no teacher, hides the field in Data mode only.
                         If TeacherID_DBSCheck.HasValue = False Then Return False
                         Return True
@@ -476,7 +476,7 @@ Partial Public Class GroupViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = RecordCardBaseViewModel.ViewModes.Data Then
+                    If ViewMode = ViewModeEnum.Data Then
                         ' No submit date, or no teacher, hides the field in Data mode only.
                         If TeacherID_DBSCheckSubmit.HasValue = False Then Return False
                         Return True
@@ -520,7 +520,7 @@ Partial Public Class GroupViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = RecordCardBaseViewModel.ViewModes.Data Then
+                    If ViewMode = ViewModeEnum.Data Then
                         ' Nothing and "" both hide the reference in Data mode.
                         If TeacherID_DBSCheckRef = "" Then Return False
                         Return True
@@ -575,7 +575,7 @@ Partial Public Class GroupViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = RecordCardBaseViewModel.ViewModes.Data Then
+                    If ViewMode = ViewModeEnum.Data Then
                         ' No sent date, or no teacher, hides the field in Data mode only.
                         If TeacherID_DBSFormSentToContactDate.HasValue = False Then Return False
                         Return True
@@ -630,7 +630,7 @@ Partial Public Class GroupViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = RecordCardBaseViewModel.ViewModes.Data Then
+                    If ViewMode = ViewModeEnum.Data Then
                         ' No returned date, or no teacher, hides the field in Data mode only.
                         If TeacherID_DBSFormReturnedFromContactDate.HasValue = False Then Return False
                         Return True
@@ -674,7 +674,7 @@ Partial Public Class GroupViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = RecordCardBaseViewModel.ViewModes.Data Then
+                    If ViewMode = ViewModeEnum.Data Then
                         ' Nothing and "" both hide the notes in Data mode.
                         If TeacherID_DBSCheckNotes = "" Then Return False
                         Return True
@@ -730,7 +730,7 @@ Partial Public Class GroupViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = RecordCardBaseViewModel.ViewModes.Data Then
+                    If ViewMode = ViewModeEnum.Data Then
                         ' No expiry date, or no teacher, hides the field in Data mode only.
                         If TeacherID_EWCRegistrationExpires.HasValue = False Then Return False
                         Return True
@@ -856,7 +856,7 @@ Partial Public Class GroupViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = RecordCardBaseViewModel.ViewModes.Data Then
+                    If ViewMode = ViewModeEnum.Data Then
                         ' Hidden in Data mode only when the stored value equals the None member
                         ' exactly; any other value keeps the field visible, even if the formatted
                         ' text comes out empty.

@@ -92,7 +92,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
             ' A label from UserGetLabelDsc wins. When it returns False, the language string
             ' "ActivityLevel" is used, with the English text as its default.
             If UserGetLabelDsc("ActivityLevel", Dsc) = False Then
-                Return XperiosLanguage.GetLanguageString(strID:="ActivityLevel", DefaultVal:="Activity Level")
+                Return XperiosLanguage.GetLanguageString("ActivityLevel", "Activity Level")
             End If
             Return Dsc
         End Get
@@ -156,7 +156,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
             ' An empty user tooltip, or Nothing since VB treats it as "", falls back to the
             ' language resource "ActivityLevel_ToolTip".
             If Dsc = "" Then
-                Return XperiosLanguage.GetLanguageString(strID:="ActivityLevel_ToolTip", DefaultVal:="Enter Activity Level")
+                Return XperiosLanguage.GetLanguageString("ActivityLevel_ToolTip", "Enter Activity Level")
             End If
             Return Dsc
         End Get
@@ -202,7 +202,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
         Get
             Dim Dsc As String = ""
             If UserGetLabelDsc("ActivitySection", Dsc) = False Then
-                Return XperiosLanguage.GetLanguageString(strID:="ActivitySection", DefaultVal:="Activity Section")
+                Return XperiosLanguage.GetLanguageString("ActivitySection", "Activity Section")
             End If
             Return Dsc
         End Get
@@ -258,7 +258,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
         Get
             Dim Dsc As String = UserDefinedToolTip("ActivitySection")
             If Dsc = "" Then
-                Return XperiosLanguage.GetLanguageString(strID:="ActivitySection_ToolTip", DefaultVal:="Enter Activity Section")
+                Return XperiosLanguage.GetLanguageString("ActivitySection_ToolTip", "Enter Activity Section")
             End If
             Return Dsc
         End Get
@@ -301,7 +301,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
         Get
             Dim Dsc As String = ""
             If UserGetLabelDsc("AgeFrom", Dsc) = False Then
-                Return XperiosLanguage.GetLanguageString(strID:="AgeFrom", DefaultVal:="Age From")
+                Return XperiosLanguage.GetLanguageString("AgeFrom", "Age From")
             End If
             Return Dsc
         End Get
@@ -331,7 +331,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
         Get
             Dim Dsc As String = UserDefinedToolTip("AgeFrom")
             If Dsc = "" Then
-                Return XperiosLanguage.GetLanguageString(strID:="AgeFrom_ToolTip", DefaultVal:="Enter Age From")
+                Return XperiosLanguage.GetLanguageString("AgeFrom_ToolTip", "Enter Age From")
             End If
             Return Dsc
         End Get
@@ -376,7 +376,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
         Get
             Dim Dsc As String = ""
             If UserGetLabelDsc("AgeTo", Dsc) = False Then
-                Return XperiosLanguage.GetLanguageString(strID:="AgeTo", DefaultVal:="Age To")
+                Return XperiosLanguage.GetLanguageString("AgeTo", "Age To")
             End If
             Return Dsc
         End Get
@@ -404,7 +404,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
         Get
             Dim Dsc As String = UserDefinedToolTip("AgeTo")
             If Dsc = "" Then
-                Return XperiosLanguage.GetLanguageString(strID:="AgeTo_ToolTip", DefaultVal:="Enter Age To")
+                Return XperiosLanguage.GetLanguageString("AgeTo_ToolTip", "Enter Age To")
             End If
             Return Dsc
         End Get
@@ -451,7 +451,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
         Get
             Dim Dsc As String = ""
             If UserGetLabelDsc("Audience", Dsc) = False Then
-                Return XperiosLanguage.GetLanguageString(strID:="Audience", DefaultVal:="Audience")
+                Return XperiosLanguage.GetLanguageString("Audience", "Audience")
             End If
             Return Dsc
         End Get
@@ -486,7 +486,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
         Get
             Dim Dsc As String = UserDefinedToolTip("Audience")
             If Dsc = "" Then
-                Return XperiosLanguage.GetLanguageString(strID:="Audience_ToolTip", DefaultVal:="Enter Audience")
+                Return XperiosLanguage.GetLanguageString("Audience_ToolTip", "Enter Audience")
             End If
             Return Dsc
         End Get
@@ -530,7 +530,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
         Get
             Dim Dsc As String = ""
             If UserGetLabelDsc("ContactName", Dsc) = False Then
-                Return XperiosLanguage.GetLanguageString(strID:="ContactName", DefaultVal:="Contact Name")
+                Return XperiosLanguage.GetLanguageString("ContactName", "Contact Name")
             End If
             Return Dsc
         End Get
@@ -564,7 +564,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
         Get
             Dim Dsc As String = UserDefinedToolTip("ContactName")
             If Dsc = "" Then
-                Return XperiosLanguage.GetLanguageString(strID:="ContactName_ToolTip", DefaultVal:="Enter Contact Name")
+                Return XperiosLanguage.GetLanguageString("ContactName_ToolTip", "Enter Contact Name")
             End If
             Return Dsc
         End Get
@@ -607,7 +607,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
         Get
             Dim Dsc As String = ""
             If UserGetLabelDsc("FullDsc", Dsc) = False Then
-                Return XperiosLanguage.GetLanguageString(strID:="FullDsc", DefaultVal:="Full")
+                Return XperiosLanguage.GetLanguageString("FullDsc", "Full")
             End If
             Return Dsc
         End Get
@@ -641,7 +641,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
         Get
             Dim Dsc As String = UserDefinedToolTip("FullDsc")
             If Dsc = "" Then
-                Return XperiosLanguage.GetLanguageString(strID:="FullDsc_ToolTip", DefaultVal:="Enter Full")
+                Return XperiosLanguage.GetLanguageString("FullDsc_ToolTip", "Enter Full")
             End If
             Return Dsc
         End Get
@@ -685,7 +685,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
         Get
             Dim Dsc As String = ""
             If UserGetLabelDsc("GroupDsc", Dsc) = False Then
-                Return XperiosLanguage.GetLanguageString(strID:="GroupDsc", DefaultVal:="Group")
+                Return XperiosLanguage.GetLanguageString("GroupDsc", "Group")
             End If
             Return Dsc
         End Get
@@ -720,7 +720,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
         Get
             Dim Dsc As String = UserDefinedToolTip("GroupDsc")
             If Dsc = "" Then
-                Return XperiosLanguage.GetLanguageString(strID:="GroupDsc_ToolTip", DefaultVal:="Enter Group")
+                Return XperiosLanguage.GetLanguageString("GroupDsc_ToolTip", "Enter Group")
             End If
             Return Dsc
         End Get
@@ -766,7 +766,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
         Get
             Dim Dsc As String = ""
             If UserGetLabelDsc("GroupID", Dsc) = False Then
-                Return XperiosLanguage.GetLanguageString(strID:="GroupID", DefaultVal:="Group ID")
+                Return XperiosLanguage.GetLanguageString("GroupID", "Group ID")
             End If
             Return Dsc
         End Get
@@ -796,7 +796,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
         Get
             Dim Dsc As String = UserDefinedToolTip("GroupID")
             If Dsc = "" Then
-                Return XperiosLanguage.GetLanguageString(strID:="GroupID_ToolTip", DefaultVal:="Enter Group ID")
+                Return XperiosLanguage.GetLanguageString("GroupID_ToolTip", "Enter Group ID")
             End If
             Return Dsc
         End Get
@@ -839,7 +839,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
         Get
             Dim Dsc As String = ""
             If UserGetLabelDsc("MinimumRequirements", Dsc) = False Then
-                Return XperiosLanguage.GetLanguageString(strID:="MinimumRequirements", DefaultVal:="Minimum Requirements")
+                Return XperiosLanguage.GetLanguageString("MinimumRequirements", "Minimum Requirements")
             End If
             Return Dsc
         End Get
@@ -873,7 +873,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
         Get
             Dim Dsc As String = UserDefinedToolTip("MinimumRequirements")
             If Dsc = "" Then
-                Return XperiosLanguage.GetLanguageString(strID:="MinimumRequirements_ToolTip", DefaultVal:="Enter Minimum Requirements")
+                Return XperiosLanguage.GetLanguageString("MinimumRequirements_ToolTip", "Enter Minimum Requirements")
             End If
             Return Dsc
         End Get
@@ -917,7 +917,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
         Get
             Dim Dsc As String = ""
             If UserGetLabelDsc("ServiceType", Dsc) = False Then
-                Return XperiosLanguage.GetLanguageString(strID:="ServiceType", DefaultVal:="Service Type")
+                Return XperiosLanguage.GetLanguageString("ServiceType", "Service Type")
             End If
             Return Dsc
         End Get
@@ -947,7 +947,7 @@ Public Class Group_SelectOnLineAvailabilityViewModel
         Get
             Dim Dsc As String = UserDefinedToolTip("ServiceType")
             If Dsc = "" Then
-                Return XperiosLanguage.GetLanguageString(strID:="ServiceType_ToolTip", DefaultVal:="Enter Service Type")
+                Return XperiosLanguage.GetLanguageString("ServiceType_ToolTip", "Enter Service Type")
             End If
             Return Dsc
         End Get

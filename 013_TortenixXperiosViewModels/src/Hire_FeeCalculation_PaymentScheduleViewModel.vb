@@ -134,7 +134,7 @@ Public Class Hire_FeeCalculation_PaymentScheduleViewModel
                     Return True
                 Case Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.DataEnums.DataformViewModeEnum.View
+                        Case Core.TortenixCoreEnums.ViewModeEnum.View
                             If Amount = 0 Then Return False
                             Return True
                         Case Else
@@ -211,7 +211,7 @@ Public Class Hire_FeeCalculation_PaymentScheduleViewModel
                     Return True
                 Case Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.DataEnums.DataformViewModeEnum.View
+                        Case Core.TortenixCoreEnums.ViewModeEnum.View
                             ' In View mode the field is hidden when no debtor is set,
                             ' including when there is no model.
                             If Not Debtor.HasValue Then Return False
@@ -290,7 +290,7 @@ Public Class Hire_FeeCalculation_PaymentScheduleViewModel
                     Return True
                 Case Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.DataEnums.DataformViewModeEnum.View
+                        Case Core.TortenixCoreEnums.ViewModeEnum.View
                             ' Comparing with "" is also True for a Nothing string, so an unset
                             ' option or a missing model hides the field in View mode.
                             If InstallmentOption = "" Then Return False
@@ -458,7 +458,7 @@ Public Class Hire_FeeCalculation_PaymentScheduleViewModel
                     Return True
                 Case Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.DataEnums.DataformViewModeEnum.View
+                        Case Core.TortenixCoreEnums.ViewModeEnum.View
                             ' A VB time-only literal means midnight on the first day of year
                             ' 1, which is Date.MinValue, the value an unset Date holds.
                             If ScheduleDate = #12:00:00 AM# Then Return False

@@ -156,7 +156,7 @@ Public Class Hire_FeeCalculation_ServiceTypeCategoryViewModel
                     Return True
                 Case Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.DataEnums.DataformViewModeEnum.View
+                        Case Core.TortenixCoreEnums.ViewModeEnum.View
                             ' In View mode the field is hidden when no debtor is set,
                             ' including when there is no model.
                             If Not Debtor.HasValue Then Return False
@@ -235,7 +235,7 @@ Public Class Hire_FeeCalculation_ServiceTypeCategoryViewModel
                     Return True
                 Case Core.TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.DataEnums.DataformViewModeEnum.View
+                        Case Core.TortenixCoreEnums.ViewModeEnum.View
                             ' Zero activities hides the count in View mode. Other modes always
                             ' show it so it can be entered.
                             If NoOfActivity = 0 Then Return False

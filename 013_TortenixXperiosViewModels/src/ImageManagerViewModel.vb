@@ -27,7 +27,7 @@ Public Class ImageManagerViewModel
         InitialiseViewModel()
     End Sub
 
-    Private m_DefaultImageType As DefaultImageModel.DefaultImageTypeEnum = DefaultImageModel.DefaultImageTypeEnum.IconGroup
+    Private m_DefaultImageType As DefaultImageModel.DefaultImageTypeEnum = DefaultImageModel.DefaultImageTypeEnum.GroupImage
     Public Property DefaultImageType As DefaultImageModel.DefaultImageTypeEnum
         Get
             Return m_DefaultImageType
@@ -436,7 +436,7 @@ Public Class ImageManagerViewModel
                 Using Session As New QuerySession
 
                     Try
-                        Session.CreateSession(TenantID, AgentID, Me.CurrentCustomerModel.CustomerNo, Guid.Empty, Guid.Empty)
+                        Session.CreateSession(TenantID, AgentID, CurrentCustomerModel.CustomerNo, Guid.Empty, Guid.Empty)
 
                         ' This local shadows the property, so the prompt uses Me to reach the
                         ' user's original text.
@@ -474,7 +474,7 @@ Public Class ImageManagerViewModel
                             ' Default images are read from a shared folder under the Primary
                             ' customer, not the current customer. The blob name is the record's
                             ' DefaultImage value.
-                            Dim Reply = Await New AzureBlobManagerProxy().ReadByteArrayAsync(AzureStoreAccountEnum.xperiosstorage, CustomerNoEnum.Primary, "Media/DefaultImage", DefaultImageRecord.DefaultImage.ToString)
+                            Dim Reply = Await New AzureBlobManagerProxy().ReadByteArrayAsync(AzureStoreAccountEnum.xperiosstorage, 100001, "Media/DefaultImage", DefaultImageRecord.DefaultImage.ToString)
                             If Reply.Success Then
                                 NewImages.Add(Reply.ReplyObject)
                             End If
@@ -603,7 +603,7 @@ Do not include any other text outside the JSON."
             If Me.ImageData Is Nothing Then
                 Dim DeleteReply = Await AzureProxy.DeleteBlobAsync(AzureStoreAccountEnum.xperiosstorage, CurrentCustomerModel.CustomerNo, Me.ImageFolder, Me.ImageName)
             Else
-                Dim SaveReply = Await AzureProxy.SaveByteArrayAsync(AzureStoreAccountEnum.xperiosstorage, CurrentCustomerModel.CustomerNo, Me.ImageFolder, Me.ImageName, Me.ImageData, "image/jpeg")
+                Dim SaveReply = Await AzureProxy.SaveByteArrayAsync(AzureStoreAccountEnum.xperiosstorage, CurrentCustomerModel.CustomerNo, Me.ImageFolder, Me.ImageName, Me.ImageData, "image/jpeg", BlobCreateOptionEnum.Overwrite)
             End If
         Catch ex As Exception
             ' The returned reply carries an error only when an exception is thrown. The delete and
@@ -631,7 +631,7 @@ Do not include any other text outside the JSON."
                 Using Session As New QuerySession
 
                     Try
-                        Session.CreateSession(TenantID, AgentID, Me.CurrentCustomerModel.CustomerNo, Guid.Empty, Guid.Empty)
+                        Session.CreateSession(TenantID, AgentID, CurrentCustomerModel.CustomerNo, Guid.Empty, Guid.Empty)
 
                         Dim AIImageSearchText = Await Session.QueryAsync($"Extract up to 3 key visual elements from the following description. Return only concrete image search friendly keywords and find the subject Items for example a Musical Item, a Dance term, a Genre. Avoid abstract concepts. Output as a comma separated list. Description: {Me.ImageSearchText}")
                         ImageSearchText = AIImageSearchText.PlainContent
@@ -675,7 +675,7 @@ Do not include any other text outside the JSON."
                 Dim RankedImages As List(Of RankedImageResult) = Nothing
                 Using Session As New QuerySession
                     Try
-                        Session.CreateSession(TenantID, AgentID, Me.CurrentCustomerModel.CustomerNo, Guid.Empty, Guid.Empty)
+                        Session.CreateSession(TenantID, AgentID, CurrentCustomerModel.CustomerNo, Guid.Empty, Guid.Empty)
 
                         Dim AIResponse = Await Session.QueryAsync(prompt)
 

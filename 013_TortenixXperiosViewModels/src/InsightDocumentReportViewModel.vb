@@ -434,8 +434,8 @@ Public Class InsightDocumentReportViewModel
 		Get
 			If m_SpecialFieldList Is Nothing Then
 				m_SpecialFieldList = New List(Of FieldExplorerItem)
-				m_SpecialFieldList.Add(New FieldExplorerItem(FieldExplorerItemTypeEnum.SpecialField, "__CurrentDate", ReportingParameters.SpecialFieldTypeEnum.CurrentDate))
-				m_SpecialFieldList.Add(New FieldExplorerItem(FieldExplorerItemTypeEnum.SpecialField, "__PageNumber", ReportingParameters.SpecialFieldTypeEnum.PageNo))
+				m_SpecialFieldList.Add(New FieldExplorerItem(FieldExplorerItemTypeEnum.SpecialField, "__CurrentDate", SpecialFieldTypeEnum.CurrentDate))
+				m_SpecialFieldList.Add(New FieldExplorerItem(FieldExplorerItemTypeEnum.SpecialField, "__PageNumber", SpecialFieldTypeEnum.PageNo))
 			End If
 			Return m_SpecialFieldList
 		End Get
@@ -1801,7 +1801,7 @@ CreatePagesAtLevelOne:
 									Dim SpecialField As SpecialField = DisplayObject
 									If SpecialField.Visible(Area.Report.EvaluateClassInstance, Area.DataRow) Then
 										Select Case SpecialField.SpecialFieldType
-											Case ReportingParameters.SpecialFieldTypeEnum.PageNo
+											Case SpecialFieldTypeEnum.PageNo
 												Dim InsightRenderObject As InsightRenderPageNo = New InsightRenderPageNo
 												InsightRenderObject.Text = ""
 												InsightRenderObject.Width = SpecialField.Width
@@ -1825,7 +1825,7 @@ CreatePagesAtLevelOne:
 												' page position, plus the height of the sub areas
 												' above this one, plus the object's own offset.
 												InsightRenderObject.Top = Me.Design.TopMargin + vPagePosition + vStartPostion + SpecialField.VertOffset
-												If SpecialField.HorizontalAlignment = ReportingParameters.HorizontalAlignmentEnum.Left Then
+												If SpecialField.HorizontalAlignment = HorizontalAlignmentEnum.Left Then
 													InsightRenderObject.Left = hPagePosition + Me.Design.LeftMargin + SpecialField.HorizOffset
 												Else
 													InsightRenderObject.Left = Me.Design.PageWidth - Me.Design.RightMargin - SpecialField.HorizOffset - SpecialField.Width
@@ -1835,7 +1835,7 @@ CreatePagesAtLevelOne:
 												If SpecialField.VertOffset + SpecialField.Height > FieldHeight Then
 													FieldHeight = SpecialField.VertOffset + SpecialField.Height
 												End If
-											Case ReportingParameters.SpecialFieldTypeEnum.CurrentDate
+											Case SpecialFieldTypeEnum.CurrentDate
 												CreateBaseFieldLabel(Level, Area, DisplayObject, vStartPostion, FieldHeight, vPagePosition, hPagePosition, InsightRenderPage)
 										End Select
 									End If
@@ -1848,8 +1848,8 @@ CreatePagesAtLevelOne:
 								Case DisplayObjectTypeEnum.Shape
 									Dim DField As BasicShape = CType(DisplayObject, BasicShape)
 									Select Case DField.ShapeType
-										Case ReportingParameters.ShapeTypeEnum.Chart
-										Case ReportingParameters.ShapeTypeEnum.Rectangle
+										Case ShapeTypeEnum.Chart
+										Case ShapeTypeEnum.Rectangle
 											DField.PropertySetter.Execute(Area.Report.EvaluateClassInstance, Area.DataRow)
 
 											If DField.Visible(Area.Report.EvaluateClassInstance, Area.DataRow) Then
@@ -1870,10 +1870,10 @@ CreatePagesAtLevelOne:
 												' or a page break closes it.
 												If Not AreaRow.Name = DField.BottomSubArea Then Me.ShapeDrawings.Add(New ShapeDrawing(DField, InsightRenderObject, vPagePosition + vStartPostion + DField.VertOffset, DField.HorizOffset))
 											End If
-										Case ReportingParameters.ShapeTypeEnum.Line
+										Case ShapeTypeEnum.Line
 											' PropertySetter runs on a clone, so the design
 											' shape keeps its designed properties.
-											Dim LineShape As New BasicShape(DField.Parent, ReportingParameters.ShapeTypeEnum.Rectangle, "Modified_" & DField.Name)
+											Dim LineShape As New BasicShape(DField.Parent, ShapeTypeEnum.Rectangle, "Modified_" & DField.Name)
 											DField.CloneShape(LineShape)
 											LineShape.PropertySetter.Execute(Area.Report.EvaluateClassInstance, Area.DataRow)
 											If LineShape.Visible(Area.Report.EvaluateClassInstance, Area.DataRow) Then
@@ -1997,7 +1997,7 @@ CreatePagesAtLevelOne:
 			InsightRenderObject.BorderStrokeThickness = DField.BorderStrokeThickness
 
 			InsightRenderObject.Top = Me.Design.TopMargin + vPagePosition + SubAreaOffset + DField.VertOffset
-			If DField.HorizontalAlignment = ReportingParameters.HorizontalAlignmentEnum.Left Then
+			If DField.HorizontalAlignment = HorizontalAlignmentEnum.Left Then
 				InsightRenderObject.Left = hPagepPosition + Me.Design.LeftMargin + DField.HorizOffset
 			Else
 				InsightRenderObject.Left = Me.Design.PageWidth - Me.Design.RightMargin - DField.HorizOffset - DField.Width
@@ -2091,24 +2091,24 @@ CreatePagesAtLevelOne:
 				Try
 					If (TypeOf DisplayObject Is BaseField AndAlso CType(DisplayObject, BaseField).EvaluateDuring = ReportStage) Or Not TypeOf DisplayObject Is BaseField Then
 						Select Case DisplayObject.DisplayObjectType
-							Case ReportingParameters.DisplayObjectTypeEnum.DataField 'Take in the current value
-							Case ReportingParameters.DisplayObjectTypeEnum.TextField
+							Case DisplayObjectTypeEnum.DataField 'Take in the current value
+							Case DisplayObjectTypeEnum.TextField
 								Dim DisplayObjectTemp As TextField = CType(DisplayObject, TextField)
 								If Not DisplayObjectTemp.EmbeddedDataFields Then Exit Select
 								' Substitution overwrites DataValue, so the {name} markers are
 								' consumed the first time this object is evaluated.
 								DisplayObjectTemp.DataValue = Me.GetEmbeddedValues(DisplayObject.Report, AreaBase.Parent, DisplayObjectTemp.DataValue, drReportLine)
-							Case ReportingParameters.DisplayObjectTypeEnum.LocalField
+							Case DisplayObjectTypeEnum.LocalField
 								CType(DisplayObject, LocalField).DataValue = Me.EvaluateField(DisplayObject, drReportLine, False) 'Call the LocalField Changed Function
-							Case ReportingParameters.DisplayObjectTypeEnum.FormulaField
+							Case DisplayObjectTypeEnum.FormulaField
 								CType(DisplayObject, FormulaField).DataValue = Me.EvaluateField(DisplayObject, drReportLine, False) 'Recreate the Formula Value
-							Case ReportingParameters.DisplayObjectTypeEnum.SummaryField
+							Case DisplayObjectTypeEnum.SummaryField
 								Dim DisplayFieldTemp As SummaryField = DisplayObject
 								' A summary field's segment is three parents up: sub area,
 								' area, then segment.
 								Dim SummaryFieldSegment As SegmentBase = DisplayFieldTemp.Parent.Parent.Parent
 								DisplayFieldTemp.DataValue = Me.GetBandSummary(FindSummaryFieldSegment(SummaryFieldSegment, DisplayFieldTemp), DisplayFieldTemp)  'Return the Value
-							Case ReportingParameters.DisplayObjectTypeEnum.SubReport
+							Case DisplayObjectTypeEnum.SubReport
 								' Sub-report data is built only while generating, never while
 								' writing pages.
 								If ReportStage = ReportStageEnum.GenerateReport Then
@@ -2182,22 +2182,22 @@ CreatePagesAtLevelOne:
 					Try
 						For Each DisplayObject As DisplayObject In SubArea.DisplayObjects
 							Select Case DisplayObject.DisplayObjectType
-								Case ReportingParameters.DisplayObjectTypeEnum.DataField,
-								   ReportingParameters.DisplayObjectTypeEnum.TextField,
-								   ReportingParameters.DisplayObjectTypeEnum.SummaryField,
-								   ReportingParameters.DisplayObjectTypeEnum.LocalField,
-								   ReportingParameters.DisplayObjectTypeEnum.SpecialField
+								Case DisplayObjectTypeEnum.DataField,
+								   DisplayObjectTypeEnum.TextField,
+								   DisplayObjectTypeEnum.SummaryField,
+								   DisplayObjectTypeEnum.LocalField,
+								   DisplayObjectTypeEnum.SpecialField
 									ResolveGreaterValue(FieldHeight, DisplayObject.VertOffset + GetActualFieldHeight(Area, DisplayObject))
-								Case ReportingParameters.DisplayObjectTypeEnum.Shape
+								Case DisplayObjectTypeEnum.Shape
 									Dim BasicShape As BasicShape = DisplayObject
 									If SubArea.Name = BasicShape.BottomSubArea Then
 										ResolveGreaterValue(FieldHeight, DisplayObject.VertOffset + DisplayObject.Height)
 									Else
 										ResolveGreaterValue(FieldHeight, DisplayObject.VertOffset)
 									End If
-								Case ReportingParameters.DisplayObjectTypeEnum.SubReport
+								Case DisplayObjectTypeEnum.SubReport
 									ResolveGreaterValue(FieldHeight, GetSegmentActualHeight(CType(DisplayObject, SubReport).InsightSubReport))
-								Case ReportingParameters.DisplayObjectTypeEnum.Image
+								Case DisplayObjectTypeEnum.Image
 									ResolveGreaterValue(FieldHeight, ((DisplayObject).VertOffset + DisplayObject.Height))
 							End Select
 						Next
@@ -2273,18 +2273,18 @@ CreatePagesAtLevelOne:
 
 		Dim DataValue As Object = Nothing
 		Select Case DisplayObject.DisplayObjectType
-			Case ReportingParameters.DisplayObjectTypeEnum.LocalField
+			Case DisplayObjectTypeEnum.LocalField
 				DataValue = CType(DisplayObject, LocalField).DataValue
-			Case ReportingParameters.DisplayObjectTypeEnum.FormulaField
+			Case DisplayObjectTypeEnum.FormulaField
 				DataValue = CType(DisplayObject, FormulaField).DataValue
-			Case ReportingParameters.DisplayObjectTypeEnum.DataField
+			Case DisplayObjectTypeEnum.DataField
 				DataValue = Me.EvaluateField(DisplayObject, DataItem, False)
-			Case ReportingParameters.DisplayObjectTypeEnum.SummaryField
+			Case DisplayObjectTypeEnum.SummaryField
 				Dim DField As SummaryField = DisplayObject
 				DataValue = DField.DataValue
-			Case ReportingParameters.DisplayObjectTypeEnum.TextField
+			Case DisplayObjectTypeEnum.TextField
 				DataValue = CType(DisplayObject, TextField).DataValue
-			Case ReportingParameters.DisplayObjectTypeEnum.SpecialField
+			Case DisplayObjectTypeEnum.SpecialField
 				DataValue = Me.EvaluateField(DisplayObject, DataItem, False)
 		End Select
 		Return DataValue
@@ -2321,7 +2321,7 @@ CreatePagesAtLevelOne:
 		If Not DataRow Is Nothing Then DisplayObject.Report.EvaluateClassInstance.GetType().GetMethod("LoadDataItem").Invoke(DisplayObject.Report.EvaluateClassInstance, New Object() {DataRow, DisplayObject.Parent.Parent.Parent})
 		Dim Value As Object = Nothing
 		Select Case DisplayObject.DisplayObjectType
-			Case ReportingParameters.DisplayObjectTypeEnum.LocalField
+			Case DisplayObjectTypeEnum.LocalField
 				Dim DField As LocalField = DisplayObject
 				Try
 					Value = DisplayObject.Report.PrimaryReport().EvaluateClassInstance.GetType().GetProperty(DField.LocalFieldName).GetValue(DisplayObject.Report.PrimaryReport().EvaluateClassInstance)
@@ -2335,7 +2335,7 @@ CreatePagesAtLevelOne:
 						Value = "'" & Value + "'"
 					End If
 				End If
-			Case ReportingParameters.DisplayObjectTypeEnum.FormulaField
+			Case DisplayObjectTypeEnum.FormulaField
 				Dim DField As FormulaField = DisplayObject
 				Try
 					Value = DisplayObject.Report.EvaluateClassInstance.GetType().GetMethod(DField.FormulaName).Invoke(DisplayObject.Report.EvaluateClassInstance, Nothing)
@@ -2349,9 +2349,9 @@ CreatePagesAtLevelOne:
 						Value = "'" & Value + "'"
 					End If
 				End If
-			Case ReportingParameters.DisplayObjectTypeEnum.SummaryField
+			Case DisplayObjectTypeEnum.SummaryField
 				Value = CType(DisplayObject, SummaryField).DataValue
-			Case ReportingParameters.DisplayObjectTypeEnum.DataField
+			Case DisplayObjectTypeEnum.DataField
 				Dim DField As DataField = DisplayObject
 				Select Case DField.DataColumn.ToLower
 					Case "__currentdate"
@@ -2414,9 +2414,9 @@ CreatePagesAtLevelOne:
 				End Select
 			' Only CurrentDate gets a value here. Page number fields get their text once the
 			' section's page count is known.
-			Case ReportingParameters.DisplayObjectTypeEnum.SpecialField
+			Case DisplayObjectTypeEnum.SpecialField
 				Select Case CType(DisplayObject, SpecialField).SpecialFieldType
-					Case ReportingParameters.SpecialFieldTypeEnum.CurrentDate
+					Case SpecialFieldTypeEnum.CurrentDate
 						If CType(DisplayObject, SpecialField).Format = "" Then
 							Value = String.Format("{0:dd-MMM-yy}", Date.Now.Date)
 						Else

@@ -355,7 +355,7 @@ Partial Public Class IssueAreaViewModel
                             End If
                         Else
                             If LKIssueAreaViewModelCollection IsNot Nothing AndAlso LKIssueAreaViewModelCollection.VMLK IsNot Nothing Then
-                                Dim VMLKX As LKIssueAreaViewModel = LKIssueAreaViewModelCollection.VMLK.Where(Function(p) p.IssueArea = Me.IssueArea).FirstOrDefault
+                                Dim VMLKX As LKIssueAreaViewModel = LKIssueAreaViewModelCollection.VMLK.Where(Function(p) p.ID = Me.IssueArea).FirstOrDefault
                                 If VMLKX IsNot Nothing Then
                                     VMLKX.LKIssueAreaModel = LKIssueArea
                                 End If
@@ -368,7 +368,7 @@ Partial Public Class IssueAreaViewModel
             If ItemModel.WasDeleted Then
                 Dim VMLKX As LKIssueAreaViewModel = Nothing
                 If LKIssueAreaViewModelCollection IsNot Nothing Then
-                    VMLKX = LKIssueAreaViewModelCollection.VMLK.Where(Function(p) p.IssueArea = Me.IssueArea).FirstOrDefault
+                    VMLKX = LKIssueAreaViewModelCollection.VMLK.Where(Function(p) p.ID = Me.IssueArea).FirstOrDefault
                     Dim LKIssueArea = VMLKX.LKIssueAreaModel
                     LKIssueAreaViewModelCollection.VMLK.Remove(VMLKX)
                     ' After removal, current is cleared when the filtered list is empty;

@@ -374,7 +374,7 @@ Public Class IssueClassificationViewModel
                     If LKIssueClassificationViewModelCollection IsNot Nothing AndAlso LKIssueClassificationViewModelCollection.VMLK IsNot Nothing Then
                         ' The entry is matched by the record's Guid. If no list entry has it, the
                         ' list is left unchanged.
-                        Dim replacementVMLK = LKIssueClassificationViewModelCollection.VMLK.Where(Function(vmlk) vmlk.IssueClassification = Me.IssueClassification).FirstOrDefault
+                        Dim replacementVMLK = LKIssueClassificationViewModelCollection.VMLK.Where(Function(vmlk) vmlk.ID = Me.IssueClassification).FirstOrDefault
                         If replacementVMLK IsNot Nothing Then
                             replacementVMLK.LKIssueClassificationModel = ReplacementLKModel
                         End If
@@ -388,7 +388,7 @@ Public Class IssueClassificationViewModel
         If ItemModel.WasDeleted Then
             Dim DeletedLKViewModel As LKIssueClassificationViewModel = Nothing
             If LKIssueClassificationViewModelCollection IsNot Nothing Then
-                DeletedLKViewModel = LKIssueClassificationViewModelCollection.VMLK.Where(Function(vmlk) vmlk.IssueClassification = Me.IssueClassification).FirstOrDefault
+                DeletedLKViewModel = LKIssueClassificationViewModelCollection.VMLK.Where(Function(vmlk) vmlk.ID = Me.IssueClassification).FirstOrDefault
                 Dim DeletedLKModel As LKIssueClassificationModel = DeletedLKViewModel.LKIssueClassificationModel
                 LKIssueClassificationViewModelCollection.VMLK.Remove(DeletedLKViewModel)
                 ' The filtered list is checked after the removal. When nothing visible remains,

@@ -108,7 +108,7 @@ Partial Public Class IssueKnownViewModel
                     Else
                         If LKIssueKnownViewModelCollection Is Nothing OrElse LKIssueKnownViewModelCollection.VMLK Is Nothing Then Exit Function
 
-                        Dim _CurrentRecord = LKIssueKnownViewModelCollection.VMLK.Where(Function(x As LKIssueKnownViewModel) x.IssueKnown = Me.IssueKnown).FirstOrDefault
+                        Dim _CurrentRecord = LKIssueKnownViewModelCollection.VMLK.Where(Function(x As LKIssueKnownViewModel) x.ID = Me.IssueKnown).FirstOrDefault
 
                         If _CurrentRecord Is Nothing Then Exit Function
 
@@ -121,7 +121,7 @@ Partial Public Class IssueKnownViewModel
 
             Dim _CurrentLKModel As LKIssueKnownViewModel = Nothing
             If LKIssueKnownViewModelCollection IsNot Nothing Then
-                _CurrentLKModel = LKIssueKnownViewModelCollection.VMLK.Where(Function(x As LKIssueKnownViewModel) x.IssueKnown = Me.IssueKnown).FirstOrDefault
+                _CurrentLKModel = LKIssueKnownViewModelCollection.VMLK.Where(Function(x As LKIssueKnownViewModel) x.ID = Me.IssueKnown).FirstOrDefault
                 ' Check if the viewmodels associated with this Model (if any) are attached to this collection.
 
                 Dim _LKModel = _CurrentLKModel.LKIssueKnownModel

@@ -535,7 +535,7 @@ Public Class IssueSeverityViewModel
                             End If
                         Else
                             If LKIssueSeverityViewModelCollection IsNot Nothing AndAlso LKIssueSeverityViewModelCollection.VMLK IsNot Nothing Then
-                                Dim LKVM As LKIssueSeverityViewModel = LKIssueSeverityViewModelCollection.VMLK.Where(Function(x) x.IssueSeverity = Me.IssueSeverity).FirstOrDefault()
+                                Dim LKVM As LKIssueSeverityViewModel = LKIssueSeverityViewModelCollection.VMLK.Where(Function(x) x.ID = Me.IssueSeverity).FirstOrDefault()
                                 If LKVM IsNot Nothing Then
                                     LKVM.LKIssueSeverityModel = LKModel
                                 End If
@@ -546,7 +546,7 @@ Public Class IssueSeverityViewModel
             ElseIf ItemModel.WasDeleted Then
                 Dim LKVM As LKIssueSeverityViewModel = Nothing
                 If LKIssueSeverityViewModelCollection IsNot Nothing Then
-                    LKVM = LKIssueSeverityViewModelCollection.VMLK.Where(Function(x) x.IssueSeverity = Me.IssueSeverity).FirstOrDefault()
+                    LKVM = LKIssueSeverityViewModelCollection.VMLK.Where(Function(x) x.ID = Me.IssueSeverity).FirstOrDefault()
                     ' When the deleted record is not in the list, the method returns here and the
                     ' sync copy is not deleted.
                     If LKVM Is Nothing Then Return

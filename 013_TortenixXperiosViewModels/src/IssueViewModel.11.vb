@@ -21,18 +21,18 @@ Partial Public Class IssueViewModel
                 ' The reply is not inspected.
                 Dim tmpEnsureItemLoadedReplyCtx As ServerReplyContext = Await Me.EnsureItemLoadedAsync
                 If Me.IssueClassification.HasValue Then
-                    Me.SelectedIssueClassificationLK = Me.AvailableIssueClassificationLK.Where(Function(p) p.IssueClassificationID = Me.IssueClassification).FirstOrDefault
+                    Me.SelectedIssueClassificationLK = Me.AvailableIssueClassificationLK.Where(Function(p) p.ID = Me.IssueClassification).FirstOrDefault
                 End If
-                Me.SelectedIssueSeverityLK = Me.IssueSeverityLK.Where(Function(p) p.SeverityID = Me.IssueSeverityID).FirstOrDefault
-                Me.SelectedIssueAreaLK = Me.IssueAreaLK.Where(Function(p) p.AreaID = Me.IssueAreaID).FirstOrDefault
+                Me.SelectedIssueSeverityLK = Me.IssueSeverityLK.Where(Function(p) p.ID = Me.IssueSeverity).FirstOrDefault
+                Me.SelectedIssueAreaLK = Me.IssueAreaLK.Where(Function(p) p.ID = Me.IssueArea).FirstOrDefault
                 If Me.IssueTeam.HasValue Then
-                    Me.SelectedIssueTeamLK = Me.IssueTeamLK.Where(Function(p) p.IssueTeamID = Me.IssueTeam).FirstOrDefault
+                    Me.SelectedIssueTeamLK = Me.IssueTeamLK.Where(Function(p) p.ID = Me.IssueTeam).FirstOrDefault
                 End If
                 ' The team selection is set above before this point because the member list comes
                 ' from the selected team.
                 If Me.AllocatedToContactID.HasValue Then
                     Me.AllocateToTeamMember_Checked = True
-                    Me.SelectedIssueTeamMemberLK = Me.SelectedIssueTeamLK.LKIssueTeamMemberViewModelList.Where(Function(p) p.TeamMemberID = Me.AllocatedToContactID).FirstOrDefault
+                    Me.SelectedIssueTeamMemberLK = Me.SelectedIssueTeamLK.LKIssueTeamMemberViewModelList.Where(Function(p) p.UserID = Me.AllocatedToContactID).FirstOrDefault
                 Else
                     Me.AllocateToTeamMember_Checked = False
                     Me.SelectedIssueTeamMemberLK = Nothing

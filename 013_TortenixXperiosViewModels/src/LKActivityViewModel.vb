@@ -446,6 +446,19 @@ Public Class LKActivityViewModel
 		End Get
 	End Property
 
+	''' <summary>
+	''' Theme colour slots that LookupIconColour returns as text; the numbers are the ones
+	''' LKTeacherActivityTypeViewModel.LookupIconColour gives for the same categories.
+	''' </summary>
+	Private Enum ThemeColour
+		Category0 = 16
+		Category3 = 17
+		Category1 = 18
+		Category7 = 19
+		Category2 = 20
+		Category5 = 21
+	End Enum
+
 	Public ReadOnly Property LookupIconColour As String
 		Get
 			' Categories without a case here, ExamActivity among them, fall through to

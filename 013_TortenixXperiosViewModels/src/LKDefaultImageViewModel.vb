@@ -121,21 +121,21 @@ Public Class LKDefaultImageViewModel
             ' and a value outside the enum gives an empty string.
             If UserGetFormattedValue("DefaultImageType", str) = False Then
                 Select Case DefaultImageType
-                    Case LKDefaultImageModel.DefaultImageTypeEnum.none
+                    Case DefaultImageModel.DefaultImageTypeEnum.none
                         Return "None"
-                    Case LKDefaultImageModel.DefaultImageTypeEnum.ActivityImage
+                    Case DefaultImageModel.DefaultImageTypeEnum.ActivityImage
                         Return "Activity"
-                    Case LKDefaultImageModel.DefaultImageTypeEnum.ServiceTypeImage
+                    Case DefaultImageModel.DefaultImageTypeEnum.ServiceTypeImage
                         Return "Service Type"
-                    Case LKDefaultImageModel.DefaultImageTypeEnum.EventImage
+                    Case DefaultImageModel.DefaultImageTypeEnum.EventImage
                         Return "Event"
-                    Case LKDefaultImageModel.DefaultImageTypeEnum.AuditionImage
+                    Case DefaultImageModel.DefaultImageTypeEnum.AuditionImage
                         Return "Audition"
-                    Case LKDefaultImageModel.DefaultImageTypeEnum.ExamSessionImage
+                    Case DefaultImageModel.DefaultImageTypeEnum.ExamSessionImage
                         Return "Exam Session"
-                    Case LKDefaultImageModel.DefaultImageTypeEnum.GroupImage
+                    Case DefaultImageModel.DefaultImageTypeEnum.GroupImage
                         Return "Group"
-                    Case LKDefaultImageModel.DefaultImageTypeEnum.ActivitySectionImage
+                    Case DefaultImageModel.DefaultImageTypeEnum.ActivitySectionImage
                         Return "Activity Section"
                     Case Else
                         Return ""

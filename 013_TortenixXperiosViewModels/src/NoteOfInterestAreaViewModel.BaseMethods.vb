@@ -221,4 +221,9 @@ Partial Public Class NoteOfInterestAreaViewModel
     End Function
 
 
+    ''' <summary>Picks the lookup entry that stands for this area.</summary>
+    Private Function FindNoteOfInterestAreaViewModel(LKViewModel As LKNoteOfInterestAreaViewModel) As Boolean
+        Return LKViewModel.ID = Me.NoteOfInterestArea
+    End Function
+
 End Class

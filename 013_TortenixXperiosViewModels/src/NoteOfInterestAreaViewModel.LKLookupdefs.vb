@@ -87,7 +87,7 @@ Partial Public Class NoteOfInterestAreaViewModel
 	Public ReadOnly Property TortenixForm_TortenixFormType() As Integer
 		Get
             If IsDesignMode Then
-                Return X_TortenixFormType.AuditionApplication
+                Return TortenixFormModel.TortenixFormTypeEnum.AuditionApplication
             End If
             Return If(TortenixForm_TortenixFormLK?.TortenixFormType, 0)
 		End Get
@@ -100,28 +100,28 @@ Partial Public Class NoteOfInterestAreaViewModel
 			' language lookup, and 0 or any unlisted value gives "".
 			If Not UserGetFormattedValue("TortenixForm_TortenixFormType", forValue) Then
                 Select Case TortenixForm_TortenixFormType
-                    Case X_TortenixFormType.AuditionApplication
+                    Case TortenixFormModel.TortenixFormTypeEnum.AuditionApplication
                         Return "Audition Application"
 
-                    Case X_TortenixFormType.EventApplication
+                    Case TortenixFormModel.TortenixFormTypeEnum.EventApplication
                         Return "Event Application"
 
-                    Case X_TortenixFormType.ExamApplication
+                    Case TortenixFormModel.TortenixFormTypeEnum.ExamApplication
                         Return "Exam Application"
 
-                    Case X_TortenixFormType.GroupApplication
+                    Case TortenixFormModel.TortenixFormTypeEnum.GroupApplication
                         Return "Group Application"
 
-                    Case X_TortenixFormType.TuitionApplication
+                    Case TortenixFormModel.TortenixFormTypeEnum.TuitionApplication
                         Return "Tuition Application"
 
-                    Case X_TortenixFormType.HireApplication
+                    Case TortenixFormModel.TortenixFormTypeEnum.HireApplication
                         Return "Hire Application"
 
-                    Case X_TortenixFormType.RecordCard
+                    Case TortenixFormModel.TortenixFormTypeEnum.RecordCard
                         Return "Record Card"
 
-                    Case X_TortenixFormType.NoteOfInterest
+                    Case TortenixFormModel.TortenixFormTypeEnum.NoteOfInterest
                         Return "Note Of Interest"
 
                     Case Else
@@ -368,7 +368,7 @@ Partial Public Class NoteOfInterestAreaViewModel
 	Public Overrides Function FilterLookup(Of T As ILKBaseViewModel)(LKName As String, LKList As List(Of T)) As List(Of T)
         Select Case LKName
             Case "TortenixForm"
-                Return LKList.Where(Function(x) DirectCast(x, ILKTortenixFormViewModel).TortenixFormType = X_TortenixFormType.NoteOfInterest AndAlso DirectCast(x, ILKTortenixFormViewModel).Archive = False).ToList
+                Return LKList.Where(Function(x) DirectCast(x, ILKTortenixFormViewModel).TortenixFormType = TortenixFormModel.TortenixFormTypeEnum.NoteOfInterest AndAlso DirectCast(x, ILKTortenixFormViewModel).Archive = False).ToList
 
             Case Else
                 Return MyBase.FilterLookup(LKName, LKList)

@@ -417,40 +417,43 @@ Public Class PaymentScheduleViewModelCollection
     End Function
     ''' <summary>
     ''' Unlike the lookup loaders, ClearList defaults to False here, so results are appended unless
-    ''' asked otherwise. The function name holds the server reply, which is returned whether or not
-    ''' it succeeded.
+    ''' asked otherwise. The server reply is returned whether or not it succeeded.
     ''' </summary>
     Public Overloads Async Function GetItemsByAcademicYearAsync(AcademicYear As Guid, Optional ClearList As Boolean = False) As Task(Of ServerModelListReplyContext(Of PaymentScheduleModel))
-        GetItemsByAcademicYearAsync = Await New DataProxy.PaymentScheduleProxy(UseMaster).GetPaymentScheduleModelListByAcademicYearAsync(AcademicYear)
-        Await LoadListAsync(GetItemsByAcademicYearAsync, ClearList)
+        Dim Reply = Await New DataProxy.PaymentScheduleProxy(UseMaster).GetPaymentScheduleModelListByAcademicYearAsync(AcademicYear)
+        Await LoadListAsync(Reply, ClearList)
 
         If Not IsDependancyViewModel Then
             LookupsLoaded = Await LoadLookupsAsync()
         End If
+        Return Reply
     End Function
     Public Overloads Async Function GetItemsByAcademicYearTermAsync(AcademicYearTerm As Guid, Optional ClearList As Boolean = False) As Task(Of ServerModelListReplyContext(Of PaymentScheduleModel))
-        GetItemsByAcademicYearTermAsync = Await New DataProxy.PaymentScheduleProxy(UseMaster).GetPaymentScheduleModelListByAcademicYearTermAsync(AcademicYearTerm)
-        Await LoadListAsync(GetItemsByAcademicYearTermAsync, ClearList)
+        Dim Reply = Await New DataProxy.PaymentScheduleProxy(UseMaster).GetPaymentScheduleModelListByAcademicYearTermAsync(AcademicYearTerm)
+        Await LoadListAsync(Reply, ClearList)
 
         If Not IsDependancyViewModel Then
             LookupsLoaded = Await LoadLookupsAsync()
         End If
+        Return Reply
     End Function
     Public Overloads Async Function GetItemsByDebtorAsync(Debtor As Guid, Optional ClearList As Boolean = False) As Task(Of ServerModelListReplyContext(Of PaymentScheduleModel))
-        GetItemsByDebtorAsync = Await New DataProxy.PaymentScheduleProxy(UseMaster).GetPaymentScheduleModelListByDebtorAsync(Debtor)
-        Await LoadListAsync(GetItemsByDebtorAsync, ClearList)
+        Dim Reply = Await New DataProxy.PaymentScheduleProxy(UseMaster).GetPaymentScheduleModelListByDebtorAsync(Debtor)
+        Await LoadListAsync(Reply, ClearList)
 
         If Not IsDependancyViewModel Then
             LookupsLoaded = Await LoadLookupsAsync()
         End If
+        Return Reply
     End Function
     Public Overloads Async Function GetItemsByStatusInvoiceTypeCardTransRefDebtorCustomerRefLast4DigitsAsync(Status As String, InvoiceType As Byte, CardTransRef As String, Debtor As Guid, CustomerRef As String, Last4Digits As String, Optional ClearList As Boolean = False) As Task(Of ServerModelListReplyContext(Of PaymentScheduleModel))
-        GetItemsByStatusInvoiceTypeCardTransRefDebtorCustomerRefLast4DigitsAsync = Await New DataProxy.PaymentScheduleProxy(UseMaster).GetPaymentScheduleModelListByStatusInvoiceTypeCardTransRefDebtorCustomerRefLast4DigitsAsync(Status, InvoiceType, CardTransRef, Debtor, CustomerRef, Last4Digits)
-        Await LoadListAsync(GetItemsByStatusInvoiceTypeCardTransRefDebtorCustomerRefLast4DigitsAsync, ClearList)
+        Dim Reply = Await New DataProxy.PaymentScheduleProxy(UseMaster).GetPaymentScheduleModelListByStatusInvoiceTypeCardTransRefDebtorCustomerRefLast4DigitsAsync(Status, InvoiceType, CardTransRef, Debtor, CustomerRef, Last4Digits)
+        Await LoadListAsync(Reply, ClearList)
 
         If Not IsDependancyViewModel Then
             LookupsLoaded = Await LoadLookupsAsync()
         End If
+        Return Reply
     End Function
 
     ''' <summary>

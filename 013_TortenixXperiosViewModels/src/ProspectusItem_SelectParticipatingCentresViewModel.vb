@@ -156,7 +156,7 @@ Public Class ProspectusItem_SelectParticipatingCentresViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.DefaultVisible
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.DefaultNotEmpty
-          Dim vm As Core.ViewModels.TortenixCoreEnums.ViewModeEnum = Me.ViewMode
+          Dim vm As TortenixCoreEnums.ViewModeEnum = Me.ViewMode
           Return True ' or False if it should be hidden when empty
       End Select
       Return False
@@ -219,7 +219,7 @@ Public Class ProspectusItem_SelectParticipatingCentresViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.DefaultVisible
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.DefaultNotEmpty
-          Dim vm As Core.ViewModels.TortenixCoreEnums.ViewModeEnum = Me.ViewMode
+          Dim vm As TortenixCoreEnums.ViewModeEnum = Me.ViewMode
           If (vm = TortenixCoreEnums.ViewModeEnum.View) Then
             ' In VB, Nothing = "" is True, so a row with no name is hidden in View mode as well as
             ' a row with an empty name.
@@ -307,7 +307,7 @@ Public Class ProspectusItem_SelectParticipatingCentresViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.DefaultVisible
           Return True
         Case TortenixCoreEnums.CheckVisibilityEnum.DefaultNotEmpty
-          Dim vm As Core.ViewModels.TortenixCoreEnums.ViewModeEnum = Me.ViewMode
+          Dim vm As TortenixCoreEnums.ViewModeEnum = Me.ViewMode
           If (vm = TortenixCoreEnums.ViewModeEnum.View) Then
             ' With a count of Nothing the comparison yields Nothing, which If treats as False. A
             ' missing count therefore stays visible, and only an explicit 0 hides the field in

@@ -189,18 +189,18 @@ Partial Public MustInherit Class PupilActivityViewModel
     ''' Each header passes a language key with the English text as the second argument. Some keys
     ''' end in _Label rather than _Header, so translations must use the key, not the property name.
     ''' </summary>
-    Public ReadOnly Property Experience_Header As String Implements IPupilActivityViewModel.Experience_Header, IXperiosViewModel.Experience_Header
+    Public ReadOnly Property Experience_Header As String Implements IPupilActivityViewModel.Experience_Header
         Get
             Return XperiosLanguage.GetLanguageString("Experience", "Experience")
         End Get
     End Property
 
-    Public ReadOnly Property Information_Header As String Implements IPupilActivityViewModel.Information_Header, IXperiosViewModel.Information_Header
+    Public ReadOnly Property Information_Header As String Implements IPupilActivityViewModel.Information_Header
         Get
             Return XperiosLanguage.GetLanguageString("Information_Label", "Information")
         End Get
     End Property
-    Public ReadOnly Property Finance_Header As String Implements IPupilActivityViewModel.Finance_Header, IXperiosViewModel.Finance_Header
+    Public ReadOnly Property Finance_Header As String Implements IPupilActivityViewModel.Finance_Header
         Get
             Return XperiosLanguage.GetLanguageString("Finance_Label", "Finance")
         End Get
@@ -217,7 +217,7 @@ Partial Public MustInherit Class PupilActivityViewModel
             Return XperiosLanguage.GetLanguageString("FeeDetails_Label", "Fee Details")
         End Get
     End Property
-    Public ReadOnly Property Details_Header As String Implements IPupilActivityViewModel.Details_Header, IXperiosViewModel.Details_Header
+    Public ReadOnly Property Details_Header As String Implements IPupilActivityViewModel.Details_Header
         Get
             Return XperiosLanguage.GetLanguageString("Details_Header", "Detail")
         End Get
@@ -228,13 +228,13 @@ Partial Public MustInherit Class PupilActivityViewModel
         End Get
     End Property
 
-    Public ReadOnly Property Tuition_Header As String Implements IPupilActivityViewModel.Tuition_Header, IXperiosViewModel.Tuition_Header
+    Public ReadOnly Property Tuition_Header As String Implements IPupilActivityViewModel.Tuition_Header
         Get
             Return XperiosLanguage.GetLanguageString("Tuition_Header", "Tuition")
         End Get
     End Property
 
-    Public ReadOnly Property Evidence_Header As String Implements IPupilActivityViewModel.Evidence_Header, IXperiosViewModel.Evidence_Header
+    Public ReadOnly Property Evidence_Header As String Implements IPupilActivityViewModel.Evidence_Header
         Get
             Return XperiosLanguage.GetLanguageString("Evidence_Label", "Evidence")
         End Get

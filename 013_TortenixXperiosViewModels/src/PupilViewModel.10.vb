@@ -72,7 +72,7 @@ Partial Public Class PupilViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' On the view form an unset date hides the field. In every other view mode the
                     ' field is shown even when empty.
-                    If Me.ViewMode = RecordDesignModels.FormViewModes.ViewForm Then
+                    If Me.ViewMode = FormViewModes.ViewForm Then
                         Return Contact2ID_ActiveToDate.HasValue
                     End If
                     Return True
@@ -141,7 +141,7 @@ Partial Public Class PupilViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = RecordDesignModels.FormViewModes.ViewForm Then
+                    If Me.ViewMode = FormViewModes.ViewForm Then
                         ' Category 0 is treated as empty, so a contact whose category is None is
                         ' hidden on the view form.
                         Return Contact2ID_ContactCategory <> 0
@@ -333,7 +333,7 @@ Partial Public Class PupilViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = RecordDesignModels.FormViewModes.ViewForm Then
+                    If Me.ViewMode = FormViewModes.ViewForm Then
                         ' In Visual Basic, comparing a Nothing string with "" counts as equal.
                         ' Notes that are Nothing and notes that are empty both hide the field on
                         ' the view form.
@@ -369,7 +369,7 @@ Partial Public Class PupilViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = RecordDesignModels.FormViewModes.ViewForm Then
+                    If Me.ViewMode = FormViewModes.ViewForm Then
                         ' Any Guid counts as present, so the view form hides the field only when
                         ' it is Nothing.
                         Return Contact2ID_ZendevioContactID.HasValue
@@ -404,7 +404,7 @@ Partial Public Class PupilViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = RecordDesignModels.FormViewModes.ViewForm Then
+                    If Me.ViewMode = FormViewModes.ViewForm Then
                         ' Any Guid counts as present, so the view form hides the field only when
                         ' it is Nothing.
                         Return Contact2ID_BusinessType.HasValue
@@ -454,7 +454,7 @@ Partial Public Class PupilViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = RecordDesignModels.FormViewModes.ViewForm Then
+                    If Me.ViewMode = FormViewModes.ViewForm Then
                         ' Exactly 0 counts as no value, so a stored longitude of 0 is hidden on
                         ' the view form just as an unset one is.
                         Return Contact2ID_Longitude <> 0
@@ -501,7 +501,7 @@ Partial Public Class PupilViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = RecordDesignModels.FormViewModes.ViewForm Then
+                    If Me.ViewMode = FormViewModes.ViewForm Then
                         ' A stored latitude of exactly 0 is treated as empty and hidden on the
                         ' view form.
                         Return Contact2ID_Latitude <> 0
@@ -573,7 +573,7 @@ Partial Public Class PupilViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = RecordDesignModels.FormViewModes.ViewForm Then
+                    If Me.ViewMode = FormViewModes.ViewForm Then
                         ' Tags that are Nothing compare equal to "" here, so both hide the field
                         ' on the view form.
                         Return Contact2ID_Tags <> ""
@@ -653,7 +653,7 @@ Partial Public Class PupilViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = RecordDesignModels.FormViewModes.ViewForm Then
+                    If Me.ViewMode = FormViewModes.ViewForm Then
                         ' The view form hides the field only when no anonymised date is stored.
                         Return Contact2ID_AnonymisedDate.HasValue
                     End If

@@ -150,7 +150,7 @@ Partial Public Class PupilViewModel
     End Property
 
     <NotInQuickLoad> <XMLExclude> <NoMerge>
-    Public Property NationalityCode_NationalityCodeLK As Nationality
+    Public Property NationalityCode_NationalityCodeLK As Zendevio.Models.Culture.Nationality
         Get
             ' With no code or no list there is nothing to match, so Nothing is returned before
             ' the cache is consulted.
@@ -168,7 +168,7 @@ Partial Public Class PupilViewModel
             End If
             Return m_NationalityCode_NationalityCodeLK
         End Get
-        Set(value As Nationality)
+        Set(value As Zendevio.Models.Culture.Nationality)
             ' Assigning Nothing only clears the cached item; NationalityCode keeps its value.
             m_NationalityCode_NationalityCodeLK = value
             If m_NationalityCode_NationalityCodeLK IsNot Nothing Then
@@ -181,9 +181,9 @@ Partial Public Class PupilViewModel
             End If
         End Set
     End Property
-    Public ReadOnly Property AvailableNationalityCodeLK As List(Of Nationality)
+    Public ReadOnly Property AvailableNationalityCodeLK As List(Of Zendevio.Models.Culture.Nationality)
         Get
-            Return ZendevioNationalityList
+            Return Zendevio.Models.Culture.ZendevioNationalityList
         End Get
     End Property
     Public ReadOnly Property NationalityCode_DisplayName As String
@@ -658,22 +658,22 @@ Partial Public Class PupilViewModel
             ' used in preference to this record's own. ParentViewModel must be set, because
             ' GetType is called on it.
             If GetType(AuditionViewModel) Is ParentViewModel.GetType Then
-                Return CType(ParentViewModel, AuditionViewModel).EthnicGroupLK.Where(Function(x) x.MasterIndex = EthnicGroupCode).FirstOrDefault.EthnicGroupDsc
+                Return CType(ParentViewModel, AuditionViewModel).EthnicGroupLK.Where(Function(x) x.ID = EthnicGroup).FirstOrDefault.EthnicGroupDsc
             ElseIf GetType(EventViewModel) Is ParentViewModel.GetType Then
-                Return CType(ParentViewModel, EventViewModel).EthnicGroupLK.Where(Function(x) x.MasterIndex = EthnicGroupCode).FirstOrDefault.EthnicGroupDsc
+                Return CType(ParentViewModel, EventViewModel).EthnicGroupLK.Where(Function(x) x.ID = EthnicGroup).FirstOrDefault.EthnicGroupDsc
             ElseIf GetType(ExamSessionViewModel) Is ParentViewModel.GetType Then
-                Return CType(ParentViewModel, ExamSessionViewModel).EthnicGroupLK.Where(Function(x) x.MasterIndex = EthnicGroupCode).FirstOrDefault.EthnicGroupDsc
+                Return CType(ParentViewModel, ExamSessionViewModel).EthnicGroupLK.Where(Function(x) x.ID = EthnicGroup).FirstOrDefault.EthnicGroupDsc
             ElseIf GetType(GroupViewModel) Is ParentViewModel.GetType Then
-                Return CType(ParentViewModel, GroupViewModel).EthnicGroupLK.Where(Function(x) x.MasterIndex = EthnicGroupCode).FirstOrDefault.EthnicGroupDsc
+                Return CType(ParentViewModel, GroupViewModel).EthnicGroupLK.Where(Function(x) x.ID = EthnicGroup).FirstOrDefault.EthnicGroupDsc
             ElseIf GetType(StudyViewModel) Is ParentViewModel.GetType Then
-                Return CType(ParentViewModel, StudyViewModel).EthnicGroupLK.Where(Function(x) x.MasterIndex = EthnicGroupCode).FirstOrDefault.EthnicGroupDsc
+                Return CType(ParentViewModel, StudyViewModel).EthnicGroupLK.Where(Function(x) x.ID = EthnicGroup).FirstOrDefault.EthnicGroupDsc
             ElseIf GetType(DebtorViewModel) Is ParentViewModel.GetType Then
-                Return CType(ParentViewModel, DebtorViewModel).EthnicGroupLK.Where(Function(x) x.MasterIndex = EthnicGroupCode).FirstOrDefault.EthnicGroupDsc
+                Return CType(ParentViewModel, DebtorViewModel).EthnicGroupLK.Where(Function(x) x.ID = EthnicGroup).FirstOrDefault.EthnicGroupDsc
             ElseIf GetType(PupilViewModel) Is ParentViewModel.GetType Then
-                Return CType(ParentViewModel, PupilViewModel).EthnicGroupLK.Where(Function(x) x.MasterIndex = EthnicGroupCode).FirstOrDefault.EthnicGroupDsc
+                Return CType(ParentViewModel, PupilViewModel).EthnicGroupLK.Where(Function(x) x.ID = EthnicGroup).FirstOrDefault.EthnicGroupDsc
             Else
                 If EthnicGroupLK IsNot Nothing Then
-                    Return EthnicGroupLK.Where(Function(x) x.MasterIndex = EthnicGroupCode).FirstOrDefault.EthnicGroupDsc
+                    Return EthnicGroupLK.Where(Function(x) x.ID = EthnicGroup).FirstOrDefault.EthnicGroupDsc
                 End If
             End If
             ' This is reached when no parent type matches and this record has no lookup list

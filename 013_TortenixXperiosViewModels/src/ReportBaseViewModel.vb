@@ -285,7 +285,7 @@ Public Class ReportBaseViewModel
             End If
             Dim ReadNoDataWarningIssued As Boolean = False
             Dim TotalRecords As Integer
-            For Each Report In DefinedReports
+            For Each Report As TortenixReport In DefinedReports
                 Try
                     ' ErrorStatus is checked before every stage because a hook, a failed read or
                     ' an empty result can set it. Any later stage is then skipped for that report.

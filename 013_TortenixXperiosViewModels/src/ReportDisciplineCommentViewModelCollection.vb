@@ -255,10 +255,10 @@ Public Class ReportDisciplineCommentViewModelCollection
       For Each Model In ServerReply.ModelList
 
         Await New ReportDisciplineCommentViewModel(
-          RootViewModel:=Me,
-          IsDependancyViewModel:=True,
+          ParentCollection:=Me,
+          Attach:=True,
           ItemModel:=Nothing,
-          LKReportDisciplineCommentViewModel:=New LKReportDisciplineCommentViewModel With {.LKReportDisciplineCommentModel = Model}).InitialiseDataloadAsync
+          LKViewModel:=New LKReportDisciplineCommentViewModel With {.LKReportDisciplineCommentModel = Model}).InitialiseDataloadAsync
 
       Next
 
@@ -303,10 +303,10 @@ Public Class ReportDisciplineCommentViewModelCollection
         End If
 
         Await New ReportDisciplineCommentViewModel(
-          RootViewModel:=Me,
-          IsDependancyViewModel:=True,
+          ParentCollection:=Me,
+          Attach:=True,
           ItemModel:=Nothing,
-          LKReportDisciplineCommentViewModel:=New LKReportDisciplineCommentViewModel With {.LKReportDisciplineCommentModel = Model}).InitialiseDataloadAsync
+          LKViewModel:=New LKReportDisciplineCommentViewModel With {.LKReportDisciplineCommentModel = Model}).InitialiseDataloadAsync
 
       Next
 
@@ -344,10 +344,10 @@ Public Class ReportDisciplineCommentViewModelCollection
         End If
 
         Await New ReportDisciplineCommentViewModel(
-          RootViewModel:=Me,
-          IsDependancyViewModel:=True,
+          ParentCollection:=Me,
+          Attach:=True,
           ItemModel:=Nothing,
-          LKReportDisciplineCommentViewModel:=New LKReportDisciplineCommentViewModel With {.LKReportDisciplineCommentModel = Model}).InitialiseDataloadAsync
+          LKViewModel:=New LKReportDisciplineCommentViewModel With {.LKReportDisciplineCommentModel = Model}).InitialiseDataloadAsync
 
       Next
 
@@ -378,10 +378,10 @@ Public Class ReportDisciplineCommentViewModelCollection
       Me.VmList.Clear()
 
       Await New ReportDisciplineCommentViewModel(
-        RootViewModel:=Me,
-        IsDependancyViewModel:=True,
+        ParentCollection:=Me,
+        Attach:=True,
         ItemModel:=ServerReply.Model,
-        LKReportDisciplineCommentViewModel:=Nothing).InitialiseDataloadAsync
+        LKViewModel:=Nothing).InitialiseDataloadAsync
 
       'Load the Lookups
       If Me.IsDependancyViewModel = False Then
@@ -476,10 +476,10 @@ Public Class ReportDisciplineCommentViewModelCollection
 
       For Each Model In ServerReply.ModelList
         Await New ReportDisciplineCommentViewModel(
-          RootViewModel:=Me,
-          IsDependancyViewModel:=True,
+          ParentCollection:=Me,
+          Attach:=True,
           ItemModel:=Model,
-          LKReportDisciplineCommentViewModel:=Nothing).InitialiseDataloadAsync
+          LKViewModel:=Nothing).InitialiseDataloadAsync
       Next
 
       'Raise a ListChanged Event on ViewModelCollection
@@ -507,10 +507,10 @@ Public Class ReportDisciplineCommentViewModelCollection
 
       If LoadedVM Is Nothing Then
         LoadedVM = New ReportDisciplineCommentViewModel(
-          RootViewModel:=Me,
-          IsDependancyViewModel:=True,
+          ParentCollection:=Me,
+          Attach:=True,
           ItemModel:=Model,
-          LKReportDisciplineCommentViewModel:=Nothing)
+          LKViewModel:=Nothing)
       Else
         LoadedVM.ItemModel = Model
       End If

@@ -861,8 +861,8 @@ Public Class ReportDisciplineViewModel
 
         ' Both category lists are loaded before the base data load, so the category filters have a
         ' source when the record is shown.
-        Call Await Me.LoadListLookupsAsync(VMReportDisciplineListLookupEnum.ReportCommentCategory)
-        Call Await Me.LoadListLookupsAsync(VMReportDisciplineListLookupEnum.ReportTechniqueCategory)
+        Await Me.LoadListLookupsAsync(VMReportDisciplineListLookupEnum.ReportCommentCategory)
+        Await Me.LoadListLookupsAsync(VMReportDisciplineListLookupEnum.ReportTechniqueCategory)
 
         Return Await MyBase.InitialiseDataloadAsync
     End Function
@@ -925,10 +925,10 @@ Public Class ReportDisciplineViewModel
                 'Load all the Dependant tables
                 'This will be defined at the next level of model
 
-                Call Await Me.LoadLinkedTablesAsync()
+                Await Me.LoadLinkedTablesAsync()
                 ' This runs after the child lists are loaded, because AfterGetItemAsync walks
                 ' their VmList to mark the lookup items.
-                Call Await Me.AfterGetItemAsync
+                Await Me.AfterGetItemAsync
                 ' Modified is cleared last, so changes raised while loading and marking lookups do
                 ' not leave a freshly read record flagged as modified.
                 Me.Modified = False
@@ -950,7 +950,7 @@ Public Class ReportDisciplineViewModel
                     ' Lookups are loaded only after the discipline's lookup item was read
                     ' successfully.
                     Me.LKViewModel = New LKReportDisciplineViewModel With {.LKReportDisciplineModel = SCR.Model}
-                    Call Await Me.LoadLookupsAsync()
+                    Await Me.LoadLookupsAsync()
                 End If
                 Return SCR
             End Using
@@ -997,7 +997,7 @@ Public Class ReportDisciplineViewModel
                     ' UpdateLKDataAsync and the child UpdateLKDataAsync calls below branch on
                     ' WasAdded, WasModified and WasDeleted. They run before AcceptAllChanges at
                     ' the end of this block.
-                    Call Await UpdateLKDataAsync(ReportDisciplineProxy, LKReportDisciplineViewModelCollection)
+                    Await UpdateLKDataAsync(ReportDisciplineProxy, LKReportDisciplineViewModelCollection)
 
                     'Refresh the List so that any changes are incorporated
                     If LKReportDisciplineViewModelCollection IsNot Nothing Then
@@ -1117,7 +1117,7 @@ Public Class ReportDisciplineViewModel
             End If
 
             ' The sync delete is sent whether or not a lookup collection was supplied.
-            Call Await ReportDisciplineProxy.DeleteReportDisciplineToSyncAsync(True, Me.ReportDiscipline)
+            Await ReportDisciplineProxy.DeleteReportDisciplineToSyncAsync(True, Me.ReportDiscipline)
 
 
         End If
@@ -1140,7 +1140,7 @@ Public Class ReportDisciplineViewModel
 
         ElseIf CType(Me.ItemModel, BaseModel).WasDeleted Then
 
-            Call Await ReportDisciplineProxy.DeleteReportDisciplineToSyncAsync(True, Me.ReportDiscipline)
+            Await ReportDisciplineProxy.DeleteReportDisciplineToSyncAsync(True, Me.ReportDiscipline)
 
 
         End If
@@ -1194,7 +1194,7 @@ Public Class ReportDisciplineViewModel
             Me.RaisePropertyChanged(NameOf(AvailableReportTechniqueLK))
         End If
 
-        Call Await Me.LoadLookupsCompletedAsync()
+        Await Me.LoadLookupsCompletedAsync()
 
         ' Always True, whether or not the lookup fetches succeeded. GetItemAsync stores this in
         ' LookupsLoaded.
@@ -1273,13 +1273,13 @@ Public Class ReportDisciplineViewModel
         ' This is a bit test. With the mask set by BeforeGetItem (ReportDisciplineComment Or
         ' ReportDisciplineTechnique), both this test and the technique test below are True.
         If (Me.IncludeDependantsMask And ViewMasks.ReportDisciplineComment) = ViewMasks.ReportDisciplineComment Then
-            Call Await Me.ReportDisciplineCommentViewModelCollection.LoadDependantListAsync(Me.ItemModel.ReportDisciplineCommentModels)
+            Await Me.ReportDisciplineCommentViewModelCollection.LoadDependantListAsync(Me.ItemModel.ReportDisciplineCommentModels)
             'Call the Refresh List to set all the LKViewmodels.
             Me.ReportDisciplineCommentViewModelCollection.RefreshCollectionList(DataEnums.SetCurrentRecordEnum.RetainCurrentRecord)
         End If
 
         If (Me.IncludeDependantsMask And ViewMasks.ReportDisciplineTechnique) = ViewMasks.ReportDisciplineTechnique Then
-            Call Await Me.ReportDisciplineTechniqueViewModelCollection.LoadDependantListAsync(Me.ItemModel.ReportDisciplineTechniqueModels)
+            Await Me.ReportDisciplineTechniqueViewModelCollection.LoadDependantListAsync(Me.ItemModel.ReportDisciplineTechniqueModels)
             'Call the Refresh List to set all the LKViewmodels.
             Me.ReportDisciplineTechniqueViewModelCollection.RefreshCollectionList(DataEnums.SetCurrentRecordEnum.RetainCurrentRecord)
         End If

@@ -18,7 +18,7 @@ Partial Public Class ReportPupilViewModelCollection
 
         ' The list is filled before lookups load, so it is already updated when LoadLookupsAsync
         ' runs.
-        Call Await LoadListAsync(objReply, ClearList)
+        Await LoadListAsync(objReply, ClearList)
         ' A dependency view model skips lookups here, and LookupsLoaded keeps its earlier value.
         If (Not MyBase.IsDependancyViewModel) Then
             Me.LookupsLoaded = Await LoadLookupsAsync()
@@ -34,7 +34,7 @@ Partial Public Class ReportPupilViewModelCollection
         Dim objProxy As New ReportPupilProxy(MyBase.UseMaster, False)
         Dim objReply = Await objProxy.GetReportPupilModelListByReportPeriodAsync(ReportPeriod)
 
-        Call Await LoadListAsync(objReply, ClearList)
+        Await LoadListAsync(objReply, ClearList)
         If (Not MyBase.IsDependancyViewModel) Then
             Me.LookupsLoaded = Await LoadLookupsAsync()
         End If
@@ -48,7 +48,7 @@ Partial Public Class ReportPupilViewModelCollection
         Dim objProxy As New ReportPupilProxy(MyBase.UseMaster, False)
         Dim objReply = Await objProxy.GetReportPupilModelListByStudyMemberAsync(StudyMember)
 
-        Call Await LoadListAsync(objReply, ClearList)
+        Await LoadListAsync(objReply, ClearList)
         If (Not MyBase.IsDependancyViewModel) Then
             Me.LookupsLoaded = Await LoadLookupsAsync()
         End If
@@ -62,7 +62,7 @@ Partial Public Class ReportPupilViewModelCollection
         Dim objProxy As New ReportPupilProxy(MyBase.UseMaster, False)
         Dim objReply = Await objProxy.GetReportPupilModelListByReportTeacherIDAsync(ReportTeacherID)
 
-        Call Await LoadListAsync(objReply, ClearList)
+        Await LoadListAsync(objReply, ClearList)
         If (Not MyBase.IsDependancyViewModel) Then
             Me.LookupsLoaded = Await LoadLookupsAsync()
         End If

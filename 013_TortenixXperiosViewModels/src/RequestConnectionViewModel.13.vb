@@ -102,7 +102,7 @@ Public ReadOnly Property HireRemission_RemissionValue As Single
                 Case CheckVisibilityEnum.Show
                     Return True
                 Case CheckVisibilityEnum.Notspecified
-                    Select Case ViewMode
+                    Select Case CType(ViewMode, TortenixCoreEnums.ViewModeEnumeration)
                         Case TortenixCoreEnums.ViewModeEnumeration.List
                             ' The getter returns 0 when HireRemission_RemissionLK is Nothing. So
                             ' List mode hides the field both for a remission whose value is
@@ -159,7 +159,7 @@ Public ReadOnly Property HireRemission_AvailableOnline As Boolean
                 Case CheckVisibilityEnum.Show
                     Return True
                 Case CheckVisibilityEnum.Notspecified
-                    Select Case ViewMode
+                    Select Case CType(ViewMode, TortenixCoreEnums.ViewModeEnumeration)
                         Case TortenixCoreEnums.ViewModeEnumeration.View
                             Return True
                         Case TortenixCoreEnums.ViewModeEnumeration.Edit
@@ -214,7 +214,7 @@ Public ReadOnly Property HireRemission_AvailableForSchoolsPortal As Boolean
                 Case CheckVisibilityEnum.Show
                     Return True
                 Case CheckVisibilityEnum.Notspecified
-                    Select Case ViewMode
+                    Select Case CType(ViewMode, TortenixCoreEnums.ViewModeEnumeration)
                         Case TortenixCoreEnums.ViewModeEnumeration.View
                             Return True
                         Case TortenixCoreEnums.ViewModeEnumeration.Edit
@@ -269,7 +269,7 @@ Public ReadOnly Property HireRemission_RequestEvidence As Boolean
                 Case CheckVisibilityEnum.Show
                     Return True
                 Case CheckVisibilityEnum.Notspecified
-                    Select Case ViewMode
+                    Select Case CType(ViewMode, TortenixCoreEnums.ViewModeEnumeration)
                         Case TortenixCoreEnums.ViewModeEnumeration.View
                             Return True
                         Case TortenixCoreEnums.ViewModeEnumeration.Edit
@@ -324,7 +324,7 @@ Public ReadOnly Property HireRemission_Funding As Guid?
                 Case CheckVisibilityEnum.Show
                     Return True
                 Case CheckVisibilityEnum.Notspecified
-                    Select Case ViewMode
+                    Select Case CType(ViewMode, TortenixCoreEnums.ViewModeEnumeration)
                         Case TortenixCoreEnums.ViewModeEnumeration.List
                             ' In List mode an unset funding hides the field. Every other mode
                             ' shows it whatever the value.
@@ -434,7 +434,7 @@ Public ReadOnly Property HireRemission_ServiceTypeCategoryGroup As Integer
                 Case CheckVisibilityEnum.Show
                     Return True
                 Case CheckVisibilityEnum.Notspecified
-                    Select Case ViewMode
+                    Select Case CType(ViewMode, TortenixCoreEnums.ViewModeEnumeration)
                         Case TortenixCoreEnums.ViewModeEnumeration.List
                             ' Zero means no flag is set, which would format as an empty string, so
                             ' List mode hides it. Any non-zero value shows, even if it only holds
@@ -772,7 +772,7 @@ Public ReadOnly Property HireRemission_ServiceType As Guid?
                 Case CheckVisibilityEnum.Show
                     Return True
                 Case CheckVisibilityEnum.Notspecified
-                    Select Case ViewMode
+                    Select Case CType(ViewMode, TortenixCoreEnums.ViewModeEnumeration)
                         Case TortenixCoreEnums.ViewModeEnumeration.List
                             ' In List mode an unset service type hides the field. Every other mode
                             ' shows it whatever the value.
@@ -827,7 +827,7 @@ Public ReadOnly Property HireRemission_FromSchoolYear As Byte
                 Case CheckVisibilityEnum.Show
                     Return True
                 Case CheckVisibilityEnum.Notspecified
-                    Select Case ViewMode
+                    Select Case CType(ViewMode, TortenixCoreEnums.ViewModeEnumeration)
                         Case TortenixCoreEnums.ViewModeEnumeration.View
                             Return True
                         Case TortenixCoreEnums.ViewModeEnumeration.Edit
@@ -882,7 +882,7 @@ Public ReadOnly Property HireRemission_ToSchoolYear As Byte
                 Case CheckVisibilityEnum.Show
                     Return True
                 Case CheckVisibilityEnum.Notspecified
-                    Select Case ViewMode
+                    Select Case CType(ViewMode, TortenixCoreEnums.ViewModeEnumeration)
                         Case TortenixCoreEnums.ViewModeEnumeration.View
                             Return True
                         Case TortenixCoreEnums.ViewModeEnumeration.Edit
@@ -927,7 +927,7 @@ Public ReadOnly Property HireRemission_ToSchoolYear As Byte
                 Case CheckVisibilityEnum.Show
                     Return True
                 Case CheckVisibilityEnum.Notspecified
-                    Select Case ViewMode
+                    Select Case CType(ViewMode, TortenixCoreEnums.ViewModeEnumeration)
                         Case TortenixCoreEnums.ViewModeEnumeration.View
                             Return True
                         Case TortenixCoreEnums.ViewModeEnumeration.Edit
@@ -992,7 +992,7 @@ Public ReadOnly Property ResourceGroup_ResourceGroupDsc As String
                 Case CheckVisibilityEnum.Show
                     Return True
                 Case CheckVisibilityEnum.Notspecified
-                    Select Case ViewMode
+                    Select Case CType(ViewMode, TortenixCoreEnums.ViewModeEnumeration)
                         Case TortenixCoreEnums.ViewModeEnumeration.List
                             ' In Visual Basic a Nothing string compares equal to "". So this hides
                             ' the description in List mode both when it is empty and when no
@@ -1047,7 +1047,7 @@ Public ReadOnly Property ResourceGroup_ResourceCategory As Guid
                 Case CheckVisibilityEnum.Show
                     Return True
                 Case CheckVisibilityEnum.Notspecified
-                    Select Case ViewMode
+                    Select Case CType(ViewMode, TortenixCoreEnums.ViewModeEnumeration)
                         Case TortenixCoreEnums.ViewModeEnumeration.View
                             Return True
                         Case TortenixCoreEnums.ViewModeEnumeration.Edit
@@ -1102,7 +1102,7 @@ Public ReadOnly Property ResourceGroup_VATCode As Guid
                 Case CheckVisibilityEnum.Show
                     Return True
                 Case CheckVisibilityEnum.Notspecified
-                    Select Case ViewMode
+                    Select Case CType(ViewMode, TortenixCoreEnums.ViewModeEnumeration)
                         Case TortenixCoreEnums.ViewModeEnumeration.View
                             Return True
                         Case TortenixCoreEnums.ViewModeEnumeration.Edit
@@ -1157,7 +1157,7 @@ Public ReadOnly Property ResourceGroup_LedgerCode As Guid
                 Case CheckVisibilityEnum.Show
                     Return True
                 Case CheckVisibilityEnum.Notspecified
-                    Select Case ViewMode
+                    Select Case CType(ViewMode, TortenixCoreEnums.ViewModeEnumeration)
                         Case TortenixCoreEnums.ViewModeEnumeration.View
                             Return True
                         Case TortenixCoreEnums.ViewModeEnumeration.Edit
@@ -1212,7 +1212,7 @@ Public ReadOnly Property ResourceGroup_ActivityRate As Guid?
                 Case CheckVisibilityEnum.Show
                     Return True
                 Case CheckVisibilityEnum.Notspecified
-                    Select Case ViewMode
+                    Select Case CType(ViewMode, TortenixCoreEnums.ViewModeEnumeration)
                         Case TortenixCoreEnums.ViewModeEnumeration.List
                             ' In List mode an unset activity rate hides the field. Every other
                             ' mode shows it whatever the value.
@@ -1265,7 +1265,7 @@ Public ReadOnly Property ResourceGroup_OfferForHire As Boolean
                 Case CheckVisibilityEnum.Show
                     Return True
                 Case CheckVisibilityEnum.Notspecified
-                    Select Case ViewMode
+                    Select Case CType(ViewMode, TortenixCoreEnums.ViewModeEnumeration)
                         Case TortenixCoreEnums.ViewModeEnumeration.View
                             Return True
                         Case TortenixCoreEnums.ViewModeEnumeration.Edit

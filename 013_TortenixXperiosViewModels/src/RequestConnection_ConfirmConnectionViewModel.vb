@@ -66,7 +66,7 @@ Public Class RequestConnection_ConfirmConnectionViewModelCollection
 
         ' The reply comes back whether or not it succeeded, so the caller can read Success and
         ' any server message.
-        GetItemsAsync = ServerReply
+        Return ServerReply
     End Function
 
 

@@ -43,7 +43,7 @@ Public Class RequestConnection_SelectOutstandingByTeacherViewModelCollection
         Dim ServerReply = Await New DataProxy.RequestConnectionProxy(Me.UseMaster, False).SelectOutstandingByTeacherAsync(TeacherID)
         Await LoadListAsync(ServerReply)
         ' The raw reply is returned so the caller can check Success itself.
-        GetItemsAsync = ServerReply
+        Return ServerReply
     End Function
 
     Private Async Function LoadListAsync(ServerReply As ServerModelListReplyContext(Of Models.RequestConnection_SelectOutstandingByTeacherModel)) As Task

@@ -159,12 +159,12 @@ Partial Public Class SLAViewModel
             ' When billing by financial year, the academic-year slot gets an empty Guid and the
             ' financial year fills the fourth slot. The last segment is always 0.
             printURL = String.Format("{0}/contactassociation/viewprintsla/{1}/{2}/{3}/{4}/0",
-                                      WebPortal.WebPortalAddress(Tortenix.Xperios.DataProxy.ProxyHelper.LiveOrTest, XperiosViewModel.CurrentCustomerModel.CustomerPrefix),
+                                      WebPortal.WebPortalAddress(ProxyHelper.LiveOrTest, XperiosViewModel.CurrentCustomerModel.CustomerPrefix),
                                       XperiosViewModel.CurrentCustomerModel.CustomerID.ToString, SLA.ToString, Guid.Empty, FinancialYear.ToString)
         Else
             ' Otherwise the academic year fills the third slot and the financial-year slot is 0.
             printURL = String.Format("{0}/contactassociation/viewprintsla/{1}/{2}/{3}/0/0",
-                                           WebPortal.WebPortalAddress(Tortenix.Xperios.DataProxy.ProxyHelper.LiveOrTest, XperiosViewModel.CurrentCustomerModel.CustomerPrefix),
+                                           WebPortal.WebPortalAddress(ProxyHelper.LiveOrTest, XperiosViewModel.CurrentCustomerModel.CustomerPrefix),
                                            XperiosViewModel.CurrentCustomerModel.CustomerID.ToString, SLA.ToString, AcademicYear.ToString)
         End If
         ' UseShellExecute must be True on .NET 8 to open a URL in the default browser. Without it,

@@ -407,7 +407,7 @@ Public Class SchoolCategoryViewModel
                         End If
                     Else
                         If LKSchoolCategoryViewModelCollection IsNot Nothing AndAlso LKSchoolCategoryViewModelCollection.VMLK IsNot Nothing Then
-                            Dim VM As LKSchoolCategoryViewModel = LKSchoolCategoryViewModelCollection.VMLK.Where(Function(m) m.SchoolCategory = Me.SchoolCategory).FirstOrDefault
+                            Dim VM As LKSchoolCategoryViewModel = LKSchoolCategoryViewModelCollection.VMLK.Where(Function(m) m.ID = Me.SchoolCategory).FirstOrDefault
                             If VM IsNot Nothing Then
                                 VM.LKSchoolCategoryModel = LK
                             End If
@@ -421,7 +421,7 @@ Public Class SchoolCategoryViewModel
 
             If LKSchoolCategoryViewModelCollection IsNot Nothing Then
 
-                VM = LKSchoolCategoryViewModelCollection.VMLK.Where(Function(m) m.SchoolCategory = Me.SchoolCategory).FirstOrDefault
+                VM = LKSchoolCategoryViewModelCollection.VMLK.Where(Function(m) m.ID = Me.SchoolCategory).FirstOrDefault
                 If VM IsNot Nothing Then
                     Dim LK As LKSchoolCategoryModel = VM.LKSchoolCategoryModel
                     LKSchoolCategoryViewModelCollection.VMLK.Remove(VM)

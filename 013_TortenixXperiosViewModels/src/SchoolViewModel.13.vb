@@ -121,6 +121,13 @@ Partial Public Class SchoolViewModel
         ''' </summary>
         TabSLA
         TabNonWorkingTime
+        ' The tab change handler's names.
+        ActivitiesTab = tabActivity
+        DiaryTab = tabDiary
+        ProspectusTab = tabProspectus
+        SlasTab = tabSchedule
+        SLATab = TabSLA
+        NonWorkingTimeTab = TabNonWorkingTime
     End Enum
 
     Public Enum VMSchoolListLookupEnum

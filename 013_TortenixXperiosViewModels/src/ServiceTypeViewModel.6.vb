@@ -22,12 +22,12 @@ Partial Public Class ServiceTypeViewModel
                 Return Nothing
             End If
             ' ItemModel takes precedence. LKServiceTypeViewModel is read, by the
-            ' ServiceTypeLKModel member name, only when there is no ItemModel. With neither
+            ' LKServiceTypeModel member name, only when there is no ItemModel. With neither
             ' present, Nothing converts to False for a Boolean.
             If (Me.ItemModel IsNot Nothing) Then
                 Return Me.ItemModel.RequestAdditionalContactsIfAdult
             ElseIf (Me.LKServiceTypeViewModel IsNot Nothing) Then
-                Return Me.LKServiceTypeViewModel.GetValue(Of Boolean)(NameOf(ServiceTypeLKModel.RequestAdditionalContactsIfAdult))
+                Return Me.LKServiceTypeViewModel.GetValue(Of Boolean)(NameOf(LKServiceTypeModel.RequestAdditionalContactsIfAdult))
             End If
             Return Nothing
         End Get
@@ -121,7 +121,7 @@ Partial Public Class ServiceTypeViewModel
             If (Me.ItemModel IsNot Nothing) Then
                 Return Me.ItemModel.RequestChangeInfoText
             ElseIf (Me.LKServiceTypeViewModel IsNot Nothing) Then
-                Return Me.LKServiceTypeViewModel.GetValue(Of String)(NameOf(ServiceTypeLKModel.RequestChangeInfoText))
+                Return Me.LKServiceTypeViewModel.GetValue(Of String)(NameOf(LKServiceTypeModel.RequestChangeInfoText))
             End If
             ' Unlike the Boolean options, this can return Nothing. The Construct-mode visibility
             ' check treats that the same as empty text.
@@ -211,7 +211,7 @@ Partial Public Class ServiceTypeViewModel
             If (Me.ItemModel IsNot Nothing) Then
                 Return Me.ItemModel.RequestDOBIfAdult
             ElseIf (Me.LKServiceTypeViewModel IsNot Nothing) Then
-                Return Me.LKServiceTypeViewModel.GetValue(Of Boolean)(NameOf(ServiceTypeLKModel.RequestDOBIfAdult))
+                Return Me.LKServiceTypeViewModel.GetValue(Of Boolean)(NameOf(LKServiceTypeModel.RequestDOBIfAdult))
             End If
             Return Nothing
         End Get
@@ -284,7 +284,7 @@ Partial Public Class ServiceTypeViewModel
             If (Me.ItemModel IsNot Nothing) Then
                 Return Me.ItemModel.Requires2ndContact
             ElseIf (Me.LKServiceTypeViewModel IsNot Nothing) Then
-                Return Me.LKServiceTypeViewModel.GetValue(Of Boolean)(NameOf(ServiceTypeLKModel.Requires2ndContact))
+                Return Me.LKServiceTypeViewModel.GetValue(Of Boolean)(NameOf(LKServiceTypeModel.Requires2ndContact))
             End If
             Return Nothing
         End Get
@@ -357,7 +357,7 @@ Partial Public Class ServiceTypeViewModel
             If (Me.ItemModel IsNot Nothing) Then
                 Return Me.ItemModel.RequiresDoctorDetails
             ElseIf (Me.LKServiceTypeViewModel IsNot Nothing) Then
-                Return Me.LKServiceTypeViewModel.GetValue(Of Boolean)(NameOf(ServiceTypeLKModel.RequiresDoctorDetails))
+                Return Me.LKServiceTypeViewModel.GetValue(Of Boolean)(NameOf(LKServiceTypeModel.RequiresDoctorDetails))
             End If
             Return Nothing
         End Get
@@ -441,7 +441,7 @@ Partial Public Class ServiceTypeViewModel
                     Return Nothing
                 End If
             ElseIf (Me.LKServiceTypeViewModel IsNot Nothing) Then
-                Return Me.LKServiceTypeViewModel.GetValue(Of Guid?)(NameOf(ServiceTypeLKModel.ResourceServiceType))
+                Return Me.LKServiceTypeViewModel.GetValue(Of Guid?)(NameOf(LKServiceTypeModel.ResourceServiceType))
             End If
             Return Nothing
         End Get
@@ -583,7 +583,7 @@ Partial Public Class ServiceTypeViewModel
             If (Me.ItemModel IsNot Nothing) Then
                 Return Me.ItemModel.SendCancelEmail
             ElseIf (Me.LKServiceTypeViewModel IsNot Nothing) Then
-                Return Me.LKServiceTypeViewModel.GetValue(Of Boolean)(NameOf(ServiceTypeLKModel.SendCancelEmail))
+                Return Me.LKServiceTypeViewModel.GetValue(Of Boolean)(NameOf(LKServiceTypeModel.SendCancelEmail))
             End If
             Return Nothing
         End Get
@@ -656,7 +656,7 @@ Partial Public Class ServiceTypeViewModel
             If (Me.ItemModel IsNot Nothing) Then
                 Return Me.ItemModel.SendNewApplicationEmail
             ElseIf (Me.LKServiceTypeViewModel IsNot Nothing) Then
-                Return Me.LKServiceTypeViewModel.GetValue(Of Boolean)(NameOf(ServiceTypeLKModel.SendNewApplicationEmail))
+                Return Me.LKServiceTypeViewModel.GetValue(Of Boolean)(NameOf(LKServiceTypeModel.SendNewApplicationEmail))
             End If
             Return Nothing
         End Get
@@ -729,7 +729,7 @@ Partial Public Class ServiceTypeViewModel
             If (Me.ItemModel IsNot Nothing) Then
                 Return Me.ItemModel.SendNewApplicationToTeacherEmail
             ElseIf (Me.LKServiceTypeViewModel IsNot Nothing) Then
-                Return Me.LKServiceTypeViewModel.GetValue(Of Boolean)(NameOf(ServiceTypeLKModel.SendNewApplicationToTeacherEmail))
+                Return Me.LKServiceTypeViewModel.GetValue(Of Boolean)(NameOf(LKServiceTypeModel.SendNewApplicationToTeacherEmail))
             End If
             Return Nothing
         End Get
@@ -802,7 +802,7 @@ Partial Public Class ServiceTypeViewModel
             If (Me.ItemModel IsNot Nothing) Then
                 Return Me.ItemModel.SendNextLessonEmail
             ElseIf (Me.LKServiceTypeViewModel IsNot Nothing) Then
-                Return Me.LKServiceTypeViewModel.GetValue(Of Boolean)(NameOf(ServiceTypeLKModel.SendNextLessonEmail))
+                Return Me.LKServiceTypeViewModel.GetValue(Of Boolean)(NameOf(LKServiceTypeModel.SendNextLessonEmail))
             End If
             Return Nothing
         End Get
@@ -875,7 +875,7 @@ Partial Public Class ServiceTypeViewModel
             If (Me.ItemModel IsNot Nothing) Then
                 Return Me.ItemModel.SendResourceAssignedEmail
             ElseIf (Me.LKServiceTypeViewModel IsNot Nothing) Then
-                Return Me.LKServiceTypeViewModel.GetValue(Of Boolean)(NameOf(ServiceTypeLKModel.SendResourceAssignedEmail))
+                Return Me.LKServiceTypeViewModel.GetValue(Of Boolean)(NameOf(LKServiceTypeModel.SendResourceAssignedEmail))
             End If
             Return Nothing
         End Get
@@ -948,7 +948,7 @@ Partial Public Class ServiceTypeViewModel
             If (Me.ItemModel IsNot Nothing) Then
                 Return Me.ItemModel.SendScheduleChangeEmail
             ElseIf (Me.LKServiceTypeViewModel IsNot Nothing) Then
-                Return Me.LKServiceTypeViewModel.GetValue(Of Boolean)(NameOf(ServiceTypeLKModel.SendScheduleChangeEmail))
+                Return Me.LKServiceTypeViewModel.GetValue(Of Boolean)(NameOf(LKServiceTypeModel.SendScheduleChangeEmail))
             End If
             Return Nothing
         End Get

@@ -70,7 +70,7 @@ Partial Public Class ServiceTypeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' In Card mode an empty field is hidden. VB string comparison treats Nothing
                     ' as equal to "", so a null subtitle is hidden too.
-                    If Me.ViewMode = Core.Enums.EditViewMode.Card Then
+                    If Me.ViewMode = EditViewMode.Card Then
                         If Me.ServiceTypeSubTitle = "" Then Return False
                     End If
                     Return True
@@ -129,7 +129,7 @@ Partial Public Class ServiceTypeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Core.Enums.EditViewMode.Card Then
+                    If Me.ViewMode = EditViewMode.Card Then
                         If Me.ServiceTypeTitle = "" Then Return False
                     End If
                     Return True
@@ -193,7 +193,7 @@ Partial Public Class ServiceTypeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' The Card-mode branch is empty, so this Boolean field is always shown when
                     ' visibility is unspecified. False is never treated as empty.
-                    If Me.ViewMode = Core.Enums.EditViewMode.Card Then
+                    If Me.ViewMode = EditViewMode.Card Then
                     End If
                     Return True
             End Select
@@ -251,7 +251,7 @@ Partial Public Class ServiceTypeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Core.Enums.EditViewMode.Card Then
+                    If Me.ViewMode = EditViewMode.Card Then
                         If Me.SignTandCsText = "" Then Return False
                     End If
                     Return True
@@ -309,7 +309,7 @@ Partial Public Class ServiceTypeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Core.Enums.EditViewMode.Card Then
+                    If Me.ViewMode = EditViewMode.Card Then
                     End If
                     Return True
             End Select
@@ -407,7 +407,7 @@ Partial Public Class ServiceTypeViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' The same holds for this Byte option: 0 is shown like any other value.
-                    If Me.ViewMode = Core.Enums.EditViewMode.Card Then
+                    If Me.ViewMode = EditViewMode.Card Then
                     End If
                     Return True
             End Select
@@ -509,7 +509,7 @@ Partial Public Class ServiceTypeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Core.Enums.EditViewMode.Card Then
+                    If Me.ViewMode = EditViewMode.Card Then
                     End If
                     Return True
             End Select
@@ -566,7 +566,7 @@ Partial Public Class ServiceTypeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Core.Enums.EditViewMode.Card Then
+                    If Me.ViewMode = EditViewMode.Card Then
                     End If
                     Return True
             End Select
@@ -668,7 +668,7 @@ Partial Public Class ServiceTypeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Core.Enums.EditViewMode.Card Then
+                    If Me.ViewMode = EditViewMode.Card Then
                         ' Only a missing value hides the field. Guid.Empty counts as set and keeps
                         ' it visible.
                         If Me.TeacherActivityType Is Nothing Then Return False
@@ -729,7 +729,7 @@ Partial Public Class ServiceTypeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Core.Enums.EditViewMode.Card Then
+                    If Me.ViewMode = EditViewMode.Card Then
                         If Me.TermsAndConditions = "" Then Return False
                     End If
                     Return True
@@ -788,7 +788,7 @@ Partial Public Class ServiceTypeViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = Core.Enums.EditViewMode.Card Then
+                    If Me.ViewMode = EditViewMode.Card Then
                         If Me.TermsAndConditionsURL = "" Then Return False
                     End If
                     Return True

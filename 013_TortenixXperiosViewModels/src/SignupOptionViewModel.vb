@@ -666,7 +666,7 @@ Public Class SignupOptionViewModel
 					ElseIf LKSignupOptionViewModelCollection IsNot Nothing AndAlso LKSignupOptionViewModelCollection.VMLK IsNot Nothing Then
 						' Record has been modified,
 						' Find it and modify the description
-						Dim OriginalViewModel As LKSignupOptionViewModel = LKSignupOptionViewModelCollection.VMLK.Where(Function(x) x.SignupOption = Me.SignupOption).FirstOrDefault
+						Dim OriginalViewModel As LKSignupOptionViewModel = LKSignupOptionViewModelCollection.VMLK.Where(Function(x) x.ID = Me.SignupOption).FirstOrDefault
 						If OriginalViewModel IsNot Nothing Then OriginalViewModel.LKSignupOptionModel = LKSignupOptionModelVar
 					End If
 				End If
@@ -680,7 +680,7 @@ Public Class SignupOptionViewModel
 			Dim OriginalViewModel As LKSignupOptionViewModel = Nothing
 			' The list entry is removed before the sync copy is deleted.
 			If LKSignupOptionViewModelCollection IsNot Nothing Then
-				OriginalViewModel = LKSignupOptionViewModelCollection.VMLK.Where(Function(x) x.SignupOption = Me.SignupOption).FirstOrDefault
+				OriginalViewModel = LKSignupOptionViewModelCollection.VMLK.Where(Function(x) x.ID = Me.SignupOption).FirstOrDefault
 				Dim temp = OriginalViewModel.LKSignupOptionModel
 				LKSignupOptionViewModelCollection.VMLK.Remove(OriginalViewModel)
 				' With nothing left in the filtered list the current item is cleared;

@@ -7,6 +7,8 @@ Imports Zendevio.Models
 
 Partial Public Class StudyMemberViewModel
 	Implements ITaskPanelViewModel
+	' Set while the full record is being loaded; the design-time placeholders below give way to it.
+	Public Property IsLoadingFull As Boolean
 	#Region "PreviousStudyMember_LeaveRequestDate"
 	
 	Public ReadOnly Property PreviousStudyMember_LeaveRequestDate_Formatted As String

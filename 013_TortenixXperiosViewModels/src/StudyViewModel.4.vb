@@ -213,10 +213,10 @@ Partial Public Class StudyViewModel
             If Bootstrapper.IsDesignMode Then
                 ' The design-mode sample is individual, which is also the value hidden in
                 ' display mode.
-                Return Models.ServiceTypeBookingTypeEnum.individual
+                Return Models.ServiceTypeModel.BookingTypeEnum.individual
             End If
             ' The property is typed Integer so it can be compared directly with the
-            ' ServiceTypeBookingTypeEnum members below.
+            ' BookingTypeEnum members below.
             Return ServiceType_ServiceTypeLK?.BookingType
         End Get
     End Property
@@ -229,13 +229,13 @@ Partial Public Class StudyViewModel
             If UserGetFormattedValue(NameOf(ServiceType_BookingType), xFormattedValue) Then Return xFormattedValue
 
             Select Case ServiceType_BookingType
-                Case Models.ServiceTypeBookingTypeEnum.individual
+                Case Models.ServiceTypeModel.BookingTypeEnum.individual
                     ' These names are literals and do not pass through XperiosLanguage.
                     ' Localised text has to come from the user-code formatted value above.
                     Return "Individual"
-                Case Models.ServiceTypeBookingTypeEnum.groups
+                Case Models.ServiceTypeModel.BookingTypeEnum.groups
                     Return "Groups"
-                Case Models.ServiceTypeBookingTypeEnum.list
+                Case Models.ServiceTypeModel.BookingTypeEnum.list
                     Return "List"
                 ' A number matching none of the three enum members formats as an empty string.
                 Case Else
@@ -267,7 +267,7 @@ Partial Public Class StudyViewModel
                         Case ECardViewMode.Display
                             ' Individual is hidden in display mode, so only Groups or List
                             ' bookings show this field on a read-only card.
-                            If ServiceType_BookingType = Models.ServiceTypeBookingTypeEnum.individual Then
+                            If ServiceType_BookingType = Models.ServiceTypeModel.BookingTypeEnum.individual Then
                                 Return False
                             End If
                         Case Else

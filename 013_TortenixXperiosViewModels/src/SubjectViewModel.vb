@@ -70,7 +70,7 @@ Partial Public Class SubjectViewModel
 
             ' A user-defined label, when present, replaces the language string.
             If UserGetLabelDsc(NameOf(ResourceGroup), ReturnString) = False Then
-                Return XperiosLanguage.GetLanguageString(NameOf(XperiosLanguage.ResourceGroup), "Resource Group")
+                Return XperiosLanguage.GetLanguageString("ResourceGroup", "Resource Group")
             End If
 
             Return ReturnString
@@ -195,7 +195,7 @@ Partial Public Class SubjectViewModel
             Dim ReturnString As String = ""
 
             If UserGetLabelDsc(NameOf(Subject), ReturnString) = False Then
-                Return XperiosLanguage.GetLanguageString(NameOf(XperiosLanguage.Subject), "Subject")
+                Return XperiosLanguage.GetLanguageString("Subject", "Subject")
             End If
 
             Return ReturnString
@@ -280,7 +280,7 @@ Partial Public Class SubjectViewModel
             Dim ReturnString As String = ""
 
             If UserGetLabelDsc(NameOf(SubjectDsc), ReturnString) = False Then
-                Return XperiosLanguage.GetLanguageString(NameOf(XperiosLanguage.SubjectDsc), "Subject")
+                Return XperiosLanguage.GetLanguageString("SubjectDsc", "Subject")
             End If
 
             Return ReturnString
@@ -542,7 +542,7 @@ Partial Public Class SubjectViewModel
             Dim ReturnString As String = ""
 
             If UserGetLabelDsc(NameOf(ResourceGroup_ResourceGroupDsc), ReturnString) = False Then
-                Return XperiosLanguage.GetLanguageString(NameOf(XperiosLanguage.ResourceGroupDsc), "Resource Group")
+                Return XperiosLanguage.GetLanguageString("ResourceGroupDsc", "Resource Group")
             End If
 
             Return ReturnString
@@ -601,7 +601,7 @@ Partial Public Class SubjectViewModel
             Dim ReturnString As String = ""
 
             If UserGetLabelDsc(NameOf(ResourceGroup_ResourceCategory), ReturnString) = False Then
-                Return XperiosLanguage.GetLanguageString(NameOf(XperiosLanguage.ResourceCategory), "Resource Category")
+                Return XperiosLanguage.GetLanguageString("ResourceCategory", "Resource Category")
             End If
 
             Return ReturnString
@@ -652,7 +652,7 @@ Partial Public Class SubjectViewModel
             Dim ReturnString As String = ""
 
             If UserGetLabelDsc(NameOf(ResourceGroup_VATCode), ReturnString) = False Then
-                Return XperiosLanguage.GetLanguageString(NameOf(XperiosLanguage.VATCode), "VATCode")
+                Return XperiosLanguage.GetLanguageString("VATCode", "VATCode")
             End If
 
             Return ReturnString
@@ -703,7 +703,7 @@ Partial Public Class SubjectViewModel
             Dim ReturnString As String = ""
 
             If UserGetLabelDsc(NameOf(ResourceGroup_LedgerCode), ReturnString) = False Then
-                Return XperiosLanguage.GetLanguageString(NameOf(XperiosLanguage.LedgerCode), "Ledger Code")
+                Return XperiosLanguage.GetLanguageString("LedgerCode", "Ledger Code")
             End If
 
             Return ReturnString
@@ -754,7 +754,7 @@ Partial Public Class SubjectViewModel
             Dim ReturnString As String = ""
 
             If UserGetLabelDsc(NameOf(ResourceGroup_ActivityRate), ReturnString) = False Then
-                Return XperiosLanguage.GetLanguageString(NameOf(XperiosLanguage.ActivityRate), "Activity Rate")
+                Return XperiosLanguage.GetLanguageString("ActivityRate", "Activity Rate")
             End If
 
             Return ReturnString
@@ -812,7 +812,7 @@ Partial Public Class SubjectViewModel
             Dim ReturnString As String = ""
 
             If UserGetLabelDsc(NameOf(ResourceGroup_OfferForHire), ReturnString) = False Then
-                Return XperiosLanguage.GetLanguageString(NameOf(XperiosLanguage.OfferForHire), "Offer For Hire")
+                Return XperiosLanguage.GetLanguageString("OfferForHire", "Offer For Hire")
             End If
 
             Return ReturnString
@@ -862,7 +862,7 @@ Partial Public Class SubjectViewModel
             Dim ReturnString As String = ""
 
             If UserGetLabelDsc(NameOf(ResourceGroup_OfferForSale), ReturnString) = False Then
-                Return XperiosLanguage.GetLanguageString(NameOf(XperiosLanguage.OfferForSale), "Offer For Sale")
+                Return XperiosLanguage.GetLanguageString("OfferForSale", "Offer For Sale")
             End If
 
             Return ReturnString
@@ -913,7 +913,7 @@ Partial Public Class SubjectViewModel
             Dim ReturnString As String = ""
 
             If UserGetLabelDsc(NameOf(ResourceGroup_AdditionalInformationForm), ReturnString) = False Then
-                Return XperiosLanguage.GetLanguageString(NameOf(XperiosLanguage.AdditionalInformationForm), "Additional Information Form")
+                Return XperiosLanguage.GetLanguageString("AdditionalInformationForm", "Additional Information Form")
             End If
 
             Return ReturnString
@@ -957,7 +957,7 @@ Partial Public Class SubjectViewModel
             Dim ReturnString As String = ""
 
             If UserGetLabelDsc(NameOf(ResourceGroup_Archive), ReturnString) = False Then
-                Return XperiosLanguage.GetLanguageString(NameOf(XperiosLanguage.Archive), "Archive")
+                Return XperiosLanguage.GetLanguageString("Archive", "Archive")
             End If
 
             Return ReturnString
@@ -1007,7 +1007,7 @@ Partial Public Class SubjectViewModel
             Dim ReturnString As String = ""
 
             If UserGetLabelDsc(NameOf(ResourceGroup_ResourceCategoryDsc), ReturnString) = False Then
-                Return XperiosLanguage.GetLanguageString(NameOf(XperiosLanguage.ResourceCategoryDsc), "Resource Category")
+                Return XperiosLanguage.GetLanguageString("ResourceCategoryDsc", "Resource Category")
             End If
 
             Return ReturnString
@@ -1065,7 +1065,7 @@ Partial Public Class SubjectViewModel
             Dim ReturnString As String = ""
 
             If UserGetLabelDsc(NameOf(ResourceGroup_ResourceCategoryType), ReturnString) = False Then
-                Return XperiosLanguage.GetLanguageString(NameOf(XperiosLanguage.ResourceCategoryType), "Resource Category Type")
+                Return XperiosLanguage.GetLanguageString("ResourceCategoryType", "Resource Category Type")
             End If
 
             Return ReturnString
@@ -1136,7 +1136,7 @@ Partial Public Class SubjectViewModel
     End Property
     Public ReadOnly Property SubjectLanguage_Label As String
         Get
-            Return XperiosLanguage.GetLanguageString(NameOf(XperiosLanguage.SubjectLanguage), "Subject Language")
+            Return XperiosLanguage.GetLanguageString("SubjectLanguage", "Subject Language")
         End Get
     End Property
 
@@ -1147,7 +1147,7 @@ Partial Public Class SubjectViewModel
     End Property
     Public ReadOnly Property OverrideTranslation_Label As String
         Get
-            Return XperiosLanguage.GetLanguageString(NameOf(XperiosLanguage.OverrideTranslation), "Override Translation")
+            Return XperiosLanguage.GetLanguageString("OverrideTranslation", "Override Translation")
         End Get
     End Property
     Public Overrides Sub InitialiseViewModel()
@@ -1198,8 +1198,8 @@ Partial Public Class SubjectViewModel
         ' These keys must match the Case strings in ShowToolBarTool and ProcessCommandAsync, or
         ' the buttons never show or never act.
         Me.ToolBarItems.Add(New ToolBarItem With {.ToolBarItemKey = "Sep3", .ToolBarItemType = ToolBarItem.ToolBarItemTypeEnum.Separator})
-        Me.ToolBarItems.Add(New ToolBarItem With {.ToolBarItemKey = "OverrideTranslation", .ToolBarToolTip = XperiosLanguage.GetLanguageString(NameOf(XperiosLanguage.OverrideTranslation), "Override Translation"), .ButtonPath = "ReplaceItem", .ToolBarItemVisibleAction = (Function() ShowToolBarTool(NameOf(OverrideTranslation)))})
-        Me.ToolBarItems.Add(New ToolBarItem With {.ToolBarItemKey = "RefreshTranslation", .ToolBarToolTip = XperiosLanguage.GetLanguageString(NameOf(XperiosLanguage.RefreshTranslations), "RefreshAsync Translations"), .ButtonPath = "Refresh", .ToolBarItemVisibleAction = (Function() ShowToolBarTool("RefreshTranslation"))})
+        Me.ToolBarItems.Add(New ToolBarItem With {.ToolBarItemKey = "OverrideTranslation", .ToolBarToolTip = XperiosLanguage.GetLanguageString("OverrideTranslation", "Override Translation"), .ButtonPath = "ReplaceItem", .ToolBarItemVisibleAction = (Function() ShowToolBarTool(NameOf(OverrideTranslation)))})
+        Me.ToolBarItems.Add(New ToolBarItem With {.ToolBarItemKey = "RefreshTranslation", .ToolBarToolTip = XperiosLanguage.GetLanguageString("RefreshTranslations", "RefreshAsync Translations"), .ButtonPath = "Refresh", .ToolBarItemVisibleAction = (Function() ShowToolBarTool("RefreshTranslation"))})
 
         Return ToolBarItems
 
@@ -1260,7 +1260,7 @@ Partial Public Class SubjectViewModel
             ' translations have not been synced since.
             If Me.HasSyncRun = False Then
                 If Me.HasSubjectChanged Then
-                    If Question(XperiosLanguage.GetLanguageString(NameOf(XperiosLanguage.RefreshTranslations_Header), "RefreshAsync Translations?"), XperiosLanguage.GetLanguageString(NameOf(XperiosLanguage.RefreshTranslations_Question), "Translations have not be refreshed and may not match with your Subject name. Press 'yes' to refresh before saving.")) Then
+                    If Question(XperiosLanguage.GetLanguageString("RefreshTranslations_Header", "RefreshAsync Translations?"), XperiosLanguage.GetLanguageString("RefreshTranslations_Question", "Translations have not be refreshed and may not match with your Subject name. Press 'yes' to refresh before saving.")) Then
                         ' If the user answers yes, the sync's reply is returned in place of the
                         ' base OKToSaveAsync check. That check runs only when the user declines or
                         ' no prompt is needed.
@@ -1577,7 +1577,7 @@ Partial Public Class SubjectViewModel
 
                 ' The progress total is one step per language, and one step is added after each
                 ' translation.
-                Using UnitOfWork As New UnitOfScreenUpdate(Me, XperiosLanguage.GetLanguageString(NameOf(XperiosLanguage.GeneratingTranslations_Label), "Generating Translations"), LanguageList.Count, 100)
+                Using UnitOfWork As New UnitOfScreenUpdate(Me, XperiosLanguage.GetLanguageString("GeneratingTranslations_Label", "Generating Translations"), LanguageList.Count, 100)
 
                     For Each lLanguageModel In LanguageList
 
@@ -1613,7 +1613,7 @@ Partial Public Class SubjectViewModel
             ' is re-translated in place.
             Case DataEnums.ObjectStateEnum.Modified
 
-                Using UnitOfWork As New UnitOfScreenUpdate(Me, XperiosLanguage.GetLanguageString(NameOf(XperiosLanguage.GeneratingTranslations_Label), "Generating Translations"), Me.SubjectLanguageViewModelCollection.VmFilteredList.Count, 100)
+                Using UnitOfWork As New UnitOfScreenUpdate(Me, XperiosLanguage.GetLanguageString("GeneratingTranslations_Label", "Generating Translations"), Me.SubjectLanguageViewModelCollection.VmFilteredList.Count, 100)
 
                     For Each lSubjectLanguageViewModel In Me.SubjectLanguageViewModelCollection.VmFilteredList
                         Dim lNewDescription As String = ""
@@ -1722,7 +1722,7 @@ Partial Public Class SubjectViewModel
 
                 Me.ItemModel = lSubjectReplyContext.Model
 
-                Call Await LoadLinkedTablesAsync()
+                Await LoadLinkedTablesAsync()
 
                 Await AfterGetItemAsync().ConfigureAwait(False)
 
@@ -1808,7 +1808,7 @@ Partial Public Class SubjectViewModel
                                 lLKSubjectViewModelCollection = CType(XperiosViewModel.ConsoleViewModel.DisplayContainerViewModel.LKViewModelCollection, LKSubjectViewModelCollection)
                             End If
 
-                            Call Await Me.UpdateLKDataAsync(lSubjectProxy, lLKSubjectViewModelCollection)
+                            Await Me.UpdateLKDataAsync(lSubjectProxy, lLKSubjectViewModelCollection)
 
                             If lLKSubjectViewModelCollection IsNot Nothing Then
                                 lLKSubjectViewModelCollection.RefreshLookupList()
@@ -1820,7 +1820,7 @@ Partial Public Class SubjectViewModel
 
                                 For Each lSubjectLanguageViewModel In Me.SubjectLanguageViewModelCollection.VmFilteredList
                                     If lSubjectLanguageViewModel.ItemModel IsNot Nothing Then
-                                        Call Await lSubjectLanguageViewModel.UpdateLKDataAsync(lSubjectLanguageProxy)
+                                        Await lSubjectLanguageViewModel.UpdateLKDataAsync(lSubjectLanguageProxy)
                                     End If
                                 Next
 
@@ -1860,7 +1860,7 @@ Partial Public Class SubjectViewModel
             Dim lSubject As New SubjectModel With {.Subject = Me.Subject, .SubjectDsc = Me.SubjectDsc, .ResourceGroup = Me.ResourceGroup}
             lSubject.Archive = Me.Archive
 
-            Call Await SubjectProxy.UpdateSubjectToSyncAsync(True, lSubject)
+            Await SubjectProxy.UpdateSubjectToSyncAsync(True, lSubject)
 
             If LKSubjectViewModelCollection IsNot Nothing Then
 
@@ -1879,7 +1879,7 @@ Partial Public Class SubjectViewModel
 
                                 Dim lLKViewModel = New LKSubjectViewModel With {.LKSubjectModel = lLKModel}
                                 LKSubjectViewModelCollection.VMLK.Add(lLKViewModel)
-                                Call Await LKSubjectViewModelCollection.SetCurrentLKViewModelAsync(lLKViewModel)
+                                Await LKSubjectViewModelCollection.SetCurrentLKViewModelAsync(lLKViewModel)
 
                             End If
                         Else
@@ -1923,15 +1923,15 @@ Partial Public Class SubjectViewModel
                 LKSubjectViewModelCollection.VMLK.Remove(lLKViewModel)
 
                 If LKSubjectViewModelCollection.VMFilteredLK.Count = 0 Then
-                    Call Await LKSubjectViewModelCollection.SetCurrentLKViewModelAsync(Nothing)
+                    Await LKSubjectViewModelCollection.SetCurrentLKViewModelAsync(Nothing)
                 Else
-                    Call Await LKSubjectViewModelCollection.SetSelectedAsync(-1)
+                    Await LKSubjectViewModelCollection.SetSelectedAsync(-1)
                 End If
 
             End If
 
             '  Updating Change on LK Collection (if exists)
-            Call Await SubjectProxy.DeleteSubjectToSyncAsync(True, Subject)
+            Await SubjectProxy.DeleteSubjectToSyncAsync(True, Subject)
 
         End If
 
@@ -1949,12 +1949,12 @@ Partial Public Class SubjectViewModel
             Dim lSubject As New SubjectModel With {.Subject = Me.Subject, .SubjectDsc = Me.SubjectDsc, .ResourceGroup = Me.ResourceGroup}
             lSubject.Archive = Me.Archive
 
-            Call Await SubjectProxy.UpdateSubjectToSyncAsync(True, lSubject)
+            Await SubjectProxy.UpdateSubjectToSyncAsync(True, lSubject)
 
         ElseIf Me.ItemModel.WasDeleted Then
 
             '  Updating Change on LK Collection (if exists)
-            Call Await SubjectProxy.DeleteSubjectToSyncAsync(True, Subject)
+            Await SubjectProxy.DeleteSubjectToSyncAsync(True, Subject)
 
         End If
 
@@ -2013,7 +2013,7 @@ Partial Public Class SubjectViewModel
 
             End Using
 
-            Call Await LoadLookupsCompletedAsync()
+            Await LoadLookupsCompletedAsync()
 
         End If
 

@@ -123,7 +123,7 @@ Partial Public Class SystemManagerViewModel
 
             ' The target container may not exist yet for this customer. It is created before
             ' any blob is written.
-            If Await NewBlobContainerClient.ExistsAsync = False Then
+            If (Await NewBlobContainerClient.ExistsAsync).Value = False Then
                 Await NewBlobContainerClient.CreateAsync
             End If
             ' === Transfer Old Blob To New Blob ===
@@ -135,7 +135,7 @@ Partial Public Class SystemManagerViewModel
             End If
             Dim OldBlobClient As BlobClient = OldBlobContainerClient.GetBlobClient(BlobName)
             ' A missing source is skipped without an ErrorList entry.
-            If Await OldBlobClient.ExistsAsync = False Then
+            If (Await OldBlobClient.ExistsAsync).Value = False Then
                 Exit Function
             End If
             Dim BlobProperties = Await OldBlobClient.GetPropertiesAsync()

@@ -1272,8 +1272,8 @@ Partial Public Class TaskResultViewModel
                     ' Lookup lists are kept in step only when the console's current container
                     ' holds a TaskResult lookup collection. Otherwise UpdateLKDataAsync only
                     ' updates the sync store.
-                    If TypeOf ConsoleViewModel.DisplayContainerViewModel.LKViewModelCollection Is LKTaskResultViewModelCollection Then
-                        lLkTaskResultCollection = CType(ConsoleViewModel.DisplayContainerViewModel.LKViewModelCollection, LKTaskResultViewModelCollection)
+                    If TypeOf XperiosViewModel.ConsoleViewModel.DisplayContainerViewModel.LKViewModelCollection Is LKTaskResultViewModelCollection Then
+                        lLkTaskResultCollection = CType(XperiosViewModel.ConsoleViewModel.DisplayContainerViewModel.LKViewModelCollection, LKTaskResultViewModelCollection)
                     End If
                     Await UpdateLKDataAsync(lTaskResultProxy, lLkTaskResultCollection)
                     ' Refreshed after UpdateLKDataAsync has added, replaced or removed the
@@ -1336,7 +1336,7 @@ Partial Public Class TaskResultViewModel
                         If LKTaskResultViewModelCollection IsNot Nothing AndAlso LKTaskResultViewModelCollection.VMLK IsNot Nothing Then
                             ' Matched by the TaskResult key. On modify, a record that is not
                             ' yet in the list is not added.
-                            Dim lLKTaskResultViewModel As LKTaskResultViewModel = LKTaskResultViewModelCollection.VMLK.Where(Function(f) f.TaskResult = Me.TaskResult).FirstOrDefault
+                            Dim lLKTaskResultViewModel As LKTaskResultViewModel = LKTaskResultViewModelCollection.VMLK.Where(Function(f) f.ID = Me.TaskResult).FirstOrDefault
                             If lLKTaskResultViewModel IsNot Nothing Then lLKTaskResultViewModel.LKTaskResultModel = lLkTaskResultModel
                         End If
                     End If
@@ -1347,7 +1347,7 @@ Partial Public Class TaskResultViewModel
             Dim lLKTaskResultViewModel As LKTaskResultViewModel = Nothing
             Dim lLKTaskResultModel As LKTaskResultModel
             If LKTaskResultViewModelCollection IsNot Nothing Then
-                lLKTaskResultViewModel = LKTaskResultViewModelCollection.VMLK.Where(Function(f) f.TaskResult = Me.TaskResult).FirstOrDefault
+                lLKTaskResultViewModel = LKTaskResultViewModelCollection.VMLK.Where(Function(f) f.ID = Me.TaskResult).FirstOrDefault
                 If lLKTaskResultViewModel IsNot Nothing Then
                     lLKTaskResultModel = lLKTaskResultViewModel.LKTaskResultModel
                     

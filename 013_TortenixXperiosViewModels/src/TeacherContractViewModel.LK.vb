@@ -1599,7 +1599,7 @@ Partial Public Class TeacherContractViewModel
     Protected Friend Async Function GetLinkedTablesAsync() As Task(Of ServerReplyContext)
         ' And with an Integer mask gives a non-zero value, which converts to True. Each child type
         ' is fetched only when its bit is set.
-        If Me.IncludeDependantsMask And IncludeDependantsMaskEnum.IncludeChildColTeacherPayScaleModels Then
+        If Me.IncludeDependantsMask And TeacherContractDependantEnum.IncludeChildColTeacherPayScaleModels Then
             Await TeacherPayScaleViewModelCollection.LoadLookupsAsync()
             Dim ret1 = Await TeacherPayScaleViewModelCollection.InitialiseDataloadAsync()
             Dim childRet1 As ServerModelListReplyContext(Of TeacherPayScaleModel) = Await TeacherPayScaleViewModelCollection.GetItemsByTeacherContractAsync(Me.TeacherContract, False)
@@ -1618,7 +1618,7 @@ Partial Public Class TeacherContractViewModel
             End Try
         End If
 
-        If Me.IncludeDependantsMask And IncludeDependantsMaskEnum.IncludeChildColTeacherContractFTEModels Then
+        If Me.IncludeDependantsMask And TeacherContractDependantEnum.IncludeChildColTeacherContractFTEModels Then
             Await TeacherContractFTEViewModelCollection.LoadLookupsAsync()
             Dim ret2 = Await TeacherContractFTEViewModelCollection.InitialiseDataloadAsync()
             Dim childRet2 As ServerModelListReplyContext(Of TeacherContractFTEModel) = Await TeacherContractFTEViewModelCollection.GetItemsByTeacherContractAsync(Me.TeacherContract, False)
@@ -1634,7 +1634,7 @@ Partial Public Class TeacherContractViewModel
             End Try
         End If
 
-        If Me.IncludeDependantsMask And IncludeDependantsMaskEnum.IncludeChildColTeacherContractAgreementModels Then
+        If Me.IncludeDependantsMask And TeacherContractDependantEnum.IncludeChildColTeacherContractAgreementModels Then
             Await TeacherContractAgreementViewModelCollection.LoadLookupsAsync()
             Dim ret3 = Await TeacherContractAgreementViewModelCollection.InitialiseDataloadAsync()
             Dim childRet3 As ServerModelListReplyContext(Of TeacherContractAgreementModel) = Await TeacherContractAgreementViewModelCollection.GetItemsByTeacherContractAsync(Me.TeacherContract, False)
@@ -1654,19 +1654,19 @@ Partial Public Class TeacherContractViewModel
     End Function
 
     Protected Overrides Async Function LoadLinkedTablesAsync() As Task(Of ServerReplyContext)
-        If Me.IncludeDependantsMask And IncludeDependantsMaskEnum.IncludeChildColTeacherPayScaleModels Then
+        If Me.IncludeDependantsMask And TeacherContractDependantEnum.IncludeChildColTeacherPayScaleModels Then
             ' Child view models are built from the model lists already on ItemModel, with the last
             ' one of each selected.
             Await TeacherPayScaleViewModelCollection.LoadDependantListAsync(Me.ItemModel.TeacherPayScaleModels)
             TeacherPayScaleViewModelCollection.RefreshCollectionList(SetCurrentRecordEnum.SetCurrentToLastItem)
         End If
 
-        If Me.IncludeDependantsMask And IncludeDependantsMaskEnum.IncludeChildColTeacherContractFTEModels Then
+        If Me.IncludeDependantsMask And TeacherContractDependantEnum.IncludeChildColTeacherContractFTEModels Then
             Await TeacherContractFTEViewModelCollection.LoadDependantListAsync(Me.ItemModel.TeacherContractFTEModels)
             TeacherContractFTEViewModelCollection.RefreshCollectionList(SetCurrentRecordEnum.SetCurrentToLastItem)
         End If
 
-        If Me.IncludeDependantsMask And IncludeDependantsMaskEnum.IncludeChildColTeacherContractAgreementModels Then
+        If Me.IncludeDependantsMask And TeacherContractDependantEnum.IncludeChildColTeacherContractAgreementModels Then
             Await TeacherContractAgreementViewModelCollection.LoadDependantListAsync(Me.ItemModel.TeacherContractAgreementModels)
             TeacherContractAgreementViewModelCollection.RefreshCollectionList(SetCurrentRecordEnum.SetCurrentToLastItem)
         End If

@@ -106,7 +106,7 @@ Partial Public Class TortenixFormItemViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           Result = True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          If Me.ViewMode = Data.DataEnums.CollectionViewModeEnum.ShowLookup Then
+          If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.ShowLookup Then
             If Me.ColumnName = "" Then
               Result = False
             Else
@@ -182,7 +182,7 @@ Partial Public Class TortenixFormItemViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           Result = True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          If Me.ViewMode = Data.DataEnums.CollectionViewModeEnum.ShowLookup Then
+          If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.ShowLookup Then
             If Me.Label = "" Then
               Result = False
             Else
@@ -258,7 +258,7 @@ Partial Public Class TortenixFormItemViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           Result = True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          If Me.ViewMode = Data.DataEnums.CollectionViewModeEnum.ShowLookup Then
+          If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.ShowLookup Then
             ' For an Integer, = Nothing tests for 0, so a zero limit is hidden in a lookup view.
             If Me.MaxChar = Nothing Then
               Result = False
@@ -334,7 +334,7 @@ Partial Public Class TortenixFormItemViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           Result = True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          If Me.ViewMode = Data.DataEnums.CollectionViewModeEnum.ShowLookup Then
+          If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.ShowLookup Then
             If Me.MaxValue = Nothing Then
               Result = False
             Else
@@ -409,7 +409,7 @@ Partial Public Class TortenixFormItemViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           Result = True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          If Me.ViewMode = Data.DataEnums.CollectionViewModeEnum.ShowLookup Then
+          If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.ShowLookup Then
             If Me.MinChar = Nothing Then
               Result = False
             Else
@@ -484,7 +484,7 @@ Partial Public Class TortenixFormItemViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           Result = True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          If Me.ViewMode = Data.DataEnums.CollectionViewModeEnum.ShowLookup Then
+          If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.ShowLookup Then
             If Me.MinValue = Nothing Then
               Result = False
             Else
@@ -564,7 +564,7 @@ Partial Public Class TortenixFormItemViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           Result = True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          Dim cvm As Data.DataEnums.CollectionViewModeEnum = Me.ViewMode
+          Dim cvm As TortenixCoreEnums.ViewModeEnum = Me.ViewMode
           Result = True
       End Select
       Return Result
@@ -631,7 +631,7 @@ Partial Public Class TortenixFormItemViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           Result = True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          Dim cvm As Data.DataEnums.CollectionViewModeEnum = Me.ViewMode
+          Dim cvm As TortenixCoreEnums.ViewModeEnum = Me.ViewMode
           Result = True
       End Select
       Return Result
@@ -741,7 +741,7 @@ Partial Public Class TortenixFormItemViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           Result = True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          Dim cvm As Data.DataEnums.CollectionViewModeEnum = Me.ViewMode
+          Dim cvm As TortenixCoreEnums.ViewModeEnum = Me.ViewMode
           Result = True
       End Select
       Return Result
@@ -962,7 +962,7 @@ Partial Public Class TortenixFormItemViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           Result = True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          Dim cvm As Data.DataEnums.CollectionViewModeEnum = Me.ViewMode
+          Dim cvm As TortenixCoreEnums.ViewModeEnum = Me.ViewMode
           Result = True
       End Select
       Return Result
@@ -1028,7 +1028,7 @@ Partial Public Class TortenixFormItemViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           Result = True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          If Me.ViewMode = Data.DataEnums.CollectionViewModeEnum.ShowLookup Then
+          If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.ShowLookup Then
             If Me.SubLabel = "" Then
               Result = False
             Else
@@ -1103,7 +1103,7 @@ Partial Public Class TortenixFormItemViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           Result = True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          If Me.ViewMode = Data.DataEnums.CollectionViewModeEnum.ShowLookup Then
+          If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.ShowLookup Then
             If Me.ValidFormula = "" Then
               Result = False
             Else
@@ -1178,7 +1178,7 @@ Partial Public Class TortenixFormItemViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Show
           Result = True
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-          If Me.ViewMode = Data.DataEnums.CollectionViewModeEnum.ShowLookup Then
+          If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.ShowLookup Then
             If Me.ValidRegex = "" Then
               Result = False
             Else

@@ -629,7 +629,7 @@ Public Class TortenixFormViewModel
 
 #Region "Properties- Miscellaneous"
     Public Overrides Sub BeforeGetItem()
-        Me.IncludeDependantsMask = DataEnums.TortenixFormIncludeDependantsMaskEnum.TortenixFormItemList
+        Me.IncludeDependantsMask = TortenixFormDependantEnum.TortenixFormItemList
     End Sub
 
     ''' <summary>
@@ -842,7 +842,7 @@ Public Class TortenixFormViewModel
 
 #Region "Get Item Definition"
 
-    Public Overrides Async Function GetItemAsync(ID As Guid, Optional IncludeDependantsMask As Integer = DataEnums.TortenixFormIncludeDependantsMaskEnum.Default_) As Task(Of ServerReplyContext)
+    Public Overrides Async Function GetItemAsync(ID As Guid, Optional IncludeDependantsMask As Integer = TortenixFormDependantEnum.Default_) As Task(Of ServerReplyContext)
         ' Set ID 
         Me.ID = ID
 
@@ -850,7 +850,7 @@ Public Class TortenixFormViewModel
 
     End Function
 
-    Public Overrides Async Function GetItemAsync(Optional IncludeDependantsMask As Integer = DataEnums.TortenixFormIncludeDependantsMaskEnum.Default_) As Task(Of ServerReplyContext)
+    Public Overrides Async Function GetItemAsync(Optional IncludeDependantsMask As Integer = TortenixFormDependantEnum.Default_) As Task(Of ServerReplyContext)
         ' Set-up IncludeDependantsMask
         Me.IncludeDependantsMask = IncludeDependantsMask
 
@@ -925,7 +925,7 @@ Public Class TortenixFormViewModel
     Protected Overrides Async Function LoadLinkedTablesAsync() As Task(Of ServerReplyContext)
         ' Both sides use the same flag, so the item list loads only when that bit is set in
         ' the mask.
-        If (IncludeDependantsMask And DataEnums.TortenixFormIncludeDependantsMaskEnum.TortenixFormItemList) = DataEnums.TortenixFormIncludeDependantsMaskEnum.TortenixFormItemList Then
+        If (IncludeDependantsMask And TortenixFormDependantEnum.TortenixFormItemList) = TortenixFormDependantEnum.TortenixFormItemList Then
             Await TortenixFormItemViewModelCollection.LoadDependantListAsync(ItemModel.TortenixFormItemModels)
             TortenixFormItemViewModelCollection.RefreshCollectionList(SetCurrentRecordEnum.last_updated)
         End If
@@ -1047,7 +1047,7 @@ Public Class TortenixFormViewModel
                         Else
                             ' Update LKTortenixFormModel in LKTortenixFormViewModelCollection.LK model collection
                             If LKTortenixFormViewModelCollection Is Nothing OrElse LKTortenixFormViewModelCollection.VMLK Is Nothing Then Return
-                            Dim tLKTortenixFormViewModel As LKTortenixFormViewModel = LKTortenixFormViewModelCollection.VMLK.Where(Function(x) x.TortenixForm = TortenixForm).FirstOrDefault
+                            Dim tLKTortenixFormViewModel As LKTortenixFormViewModel = LKTortenixFormViewModelCollection.VMLK.Where(Function(x) x.ID = TortenixForm).FirstOrDefault
                             If tLKTortenixFormViewModel IsNot Nothing Then
                                 tLKTortenixFormViewModel.LKTortenixFormModel = tLKTortenixFormModel
                             End If

@@ -701,7 +701,7 @@ Public Class TranslationViewModel
                             ' A modified row is matched on Translation and its model is
                             ' replaced in place, so its position and selection in the list are
                             ' kept.
-                            Dim UpdateLKTranslationViewModel As LKTranslationViewModel = LKTranslationViewModelCollection.VMLK.Where(Function(lk) lk.Translation = vLKModel.Translation).FirstOrDefault
+                            Dim UpdateLKTranslationViewModel As LKTranslationViewModel = LKTranslationViewModelCollection.VMLK.Where(Function(lk) lk.ID = vLKModel.Translation).FirstOrDefault
                             If UpdateLKTranslationViewModel IsNot Nothing Then
                                 UpdateLKTranslationViewModel.LKTranslationModel = vLKModel
                             End If
@@ -718,7 +718,7 @@ Public Class TranslationViewModel
 
             If LKTranslationViewModelCollection IsNot Nothing Then
 
-                DeleteLKTranslationViewModel = LKTranslationViewModelCollection.VMLK.Where(Function(lk) lk.Translation = Me.Translation).FirstOrDefault
+                DeleteLKTranslationViewModel = LKTranslationViewModelCollection.VMLK.Where(Function(lk) lk.ID = Me.Translation).FirstOrDefault
 
                 If DeleteLKTranslationViewModel IsNot Nothing Then
                     Dim LKTranslationModel As LKTranslationModel = DeleteLKTranslationViewModel.LKTranslationModel

@@ -196,6 +196,7 @@ Public Partial Class TuitionApplicantViewModel
                 VenueContactID_ContactLK.ContactCategory <> ContactModel.ContactCategoryEnum.None) Then
 
                 System.Threading.Tasks.Task.Run(Async Function() As Task
+                                                    Await LoadLKSchoolModelAsync()
                                                 End Function)
             End If
             Return m_LKSchoolModel

@@ -22,22 +22,22 @@ Partial Public Class TuitionApplicantViewModel
             ' These properties return before the code below runs. They never set the parent
             ' Modified, never trigger CheckCalculationRequired and never reach the base
             ' PropertyModified.
-            Case NameOf(m_TuitionApplicantViewModel.AdditionalInformationXML), NameOf(m_TuitionApplicantViewModel.HireInformationXML), NameOf(m_TuitionApplicantViewModel.InvoiceTransID)
+            Case NameOf(AdditionalInformationXML), NameOf(HireInformationXML), NameOf(InvoiceTransID)
                 Return
-            Case NameOf(m_TuitionApplicantModel.Activity)
+            Case NameOf(TuitionApplicantModel.Activity)
                 ' Activity and venue changes rebuild the same text, for example "Piano at Main
                 ' Hall".
                 Narrative = $"{Activity_ActivityDsc} at {VenueName}"
-            Case NameOf(m_TuitionApplicantModel.VenueContactID)
+            Case NameOf(TuitionApplicantModel.VenueContactID)
                 Narrative = $"{Activity_ActivityDsc} at {VenueName}"
-            Case NameOf(m_TuitionApplicantModel.VATCode)
+            Case NameOf(TuitionApplicantModel.VATCode)
                 VATRate = VATCode_VATCodeLK.VATRate
-            Case NameOf(m_TuitionApplicantModel.ActivityRate)
+            Case NameOf(TuitionApplicantModel.ActivityRate)
                 ' Exit Select only leaves the Select. The modified flag, calculation check and
                 ' base call below still run.
                 If ActivityRate_ActivityRateLK Is Nothing Then Exit Select
                 ActivityPlanType = ActivityRate_ActivityRateLK.ActivityPlanType
-            Case NameOf(m_TuitionApplicantModel.TeacherID)
+            Case NameOf(TuitionApplicantModel.TeacherID)
                 If TeacherID.HasValue Then 'loading a teacher into the record
                     Me.LKTuitionApplicantViewModel.LKTuitionApplicantModel.TeacherFirstName = TeacherID_TeacherLK.FirstName
                     Me.LKTuitionApplicantViewModel.LKTuitionApplicantModel.TeacherLastName = TeacherID_TeacherLK.LastName
@@ -50,7 +50,7 @@ Partial Public Class TuitionApplicantViewModel
                 ' TeacherName is raised in both branches, so clearing the teacher also refreshes
                 ' the display.
                 RaisePropertyChanged(NameOf(TeacherName))
-            Case NameOf(m_TuitionApplicantModel.StartDate)
+            Case NameOf(TuitionApplicantModel.StartDate)
                 'if the pupil activity is not part of the pupil activity bulk actions which sets its own academic year
                 If Not IsInActivity OrElse ItemModel.ObjectState = ObjectStateEnum.[New] Then
                     ' Picks the earliest academic year whose YearEnd is on or after StartDate. For
@@ -61,7 +61,7 @@ Partial Public Class TuitionApplicantViewModel
                         DisplayMessage("ValidateAsync Start Date", "You have selected an Academic Year yet to be defined")
                         ' Restores the previous start date when no defined academic year ends on
                         ' or after the new one. AcademicYear is left as it was.
-                        StartDate = OldValue
+                        StartDate = CType(CObj(OldValue), Date?)
                     Else
                         AcademicYear = YearCheck.ID
                     End If
@@ -322,14 +322,6 @@ Partial Public Class TuitionApplicantViewModel
 
 
 
-    Private Sub PupilViewModelPropertyChanged(sender As Object, e As System.ComponentModel.PropertyChangedEventArgs)
-        Select Case e.PropertyName
-            Case NameOf(m_PupilViewModel.ContactConsentViewModelCollection)
-                ' Consent visibility follows the pupil's consent collection.
-                RaisePropertyChanged(NameOf(PupilConsentDetails_Visible))
-        End Select
-    End Sub
-
     Public Async Function LoadTuitionApplicantRemissionEvidenceAsync() As Task(Of ServerReplyContext)
         ' When no evidence is required, loading is skipped and success is reported.
         If EvidenceRequired Then
@@ -340,21 +332,6 @@ Partial Public Class TuitionApplicantViewModel
         Return New ServerReplyContext(ServerReplyMessage.Class_ActionSuccessful)
     End Function
 
-
-    ''' <summary>
-    ''' Calculate Activity Cost
-    ''' </summary>
-    ''' <returns></returns>
-    ''' <remarks></remarks>
-    Protected Friend Overrides Async Function CalculateValuesAsync() As Task(Of ServerReplyContext)
-
-        ' When ActivityCondition is false, no recalculation happens and success is reported.
-        If ActivityCondition Then
-            Return Await MyBase.CalculateValuesAsync()
-
-        End If
-        Return New ServerReplyContext(ServerReplyMessage.Class_ActionSuccessful)
-    End Function
 
     Public Async Function LoadTuitionDiaryInfoAsync() As Task(Of ServerReplyContext)
         'load the pupil's diary

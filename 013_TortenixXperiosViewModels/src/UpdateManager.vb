@@ -45,9 +45,9 @@ Public Class UpdateManager
             ' Unzip the updated archive into distributions folder
             Dim UpdaterZip As New FileInfo(Path.Combine(DistroPath, "Tortenix.Xperios.UpdaterX64.zip"))
             If UpdaterZip.Exists Then
-                ZipFile.ExtractToDirectory(UpdaterZip.FullName,
-                                           UpdaterPath,
-                                           True)
+                ' The archive replaces whatever an earlier unzip left in the updater folder.
+                If Directory.Exists(UpdaterPath) Then Directory.Delete(UpdaterPath, True)
+                ZipFile.ExtractToDirectory(UpdaterZip.FullName, UpdaterPath)
             End If
 
         Catch ex As Exception
@@ -62,7 +62,8 @@ Public Class UpdateManager
             For Each UpdaterFilePath In Directory.GetFiles(UpdaterPath)
                 Dim UpdaterFilename = Path.GetFileName(UpdaterFilePath)
                 Dim InstallationFilePath = Path.Combine(ExecutableFolderPath, UpdaterFilename)
-                File.Move(UpdaterFilePath, InstallationFilePath, True)
+                File.Copy(UpdaterFilePath, InstallationFilePath, True)
+                File.Delete(UpdaterFilePath)
             Next
 
         Catch ex As Exception
@@ -134,9 +135,9 @@ Public Class UpdateManager
                 Dim FolderPath As String = If(Component.Element("FilePath"), "")
 
                 ' Check for the file existing in local - if not available, download it
-                If FileName.ToLower.Contains("tortenix",
-                                            StringComparison.CurrentCultureIgnoreCase) AndAlso FileName.ToLower.Contains(".dll",
-                                                                                                                        StringComparison.CurrentCultureIgnoreCase) Then
+                If FileName.ToLower.IndexOf("tortenix",
+                                            StringComparison.CurrentCultureIgnoreCase) >= 0 AndAlso FileName.ToLower.IndexOf(".dll",
+                                                                                                                        StringComparison.CurrentCultureIgnoreCase) >= 0 Then
                     Dim DestinationFilePath = DistroPath & "\" & FileName
                     If FolderPath <> "" Then
                         DestinationFilePath = DistroPath & "\" & FolderPath & "\" & FileName

@@ -156,7 +156,7 @@ Partial Public Class UserGroupRightViewModel
                     ' When creating, the key is hidden until it has a value. In every other mode
                     ' it is shown.
                     Select Case ViewMode
-                        Case ViewModelMode.Create
+                        Case TortenixCoreEnums.ViewModeEnum.Create
                             If FunctionKey = "" Then Return False Else Return True
                         Case Else
                             Return True
@@ -542,7 +542,7 @@ Partial Public Class UserGroupRightViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case ViewModelMode.Create
+                        Case TortenixCoreEnums.ViewModeEnum.Create
                             If UserGroup_UserGroupDsc = "" Then Return False Else Return True
                         Case Else
                             Return True

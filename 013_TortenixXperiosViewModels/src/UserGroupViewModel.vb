@@ -441,8 +441,8 @@ Public Class UserGroupViewModel
                     LKViewModelCollection = Nothing
                     ' The console's lookup list is used only when it holds user groups. Otherwise
                     ' only the sync copy is updated.
-                    If TypeOf ConsoleViewModel.DisplayContainerViewModel.LKViewModelCollection Is LKUserGroupViewModelCollection Then
-                        LKViewModelCollection = DirectCast(ConsoleViewModel.DisplayContainerViewModel.LKViewModelCollection, LKUserGroupViewModelCollection)
+                    If TypeOf XperiosViewModel.ConsoleViewModel.DisplayContainerViewModel.LKViewModelCollection Is LKUserGroupViewModelCollection Then
+                        LKViewModelCollection = DirectCast(XperiosViewModel.ConsoleViewModel.DisplayContainerViewModel.LKViewModelCollection, LKUserGroupViewModelCollection)
                     End If
 
 
@@ -507,7 +507,7 @@ Public Class UserGroupViewModel
                             Else
                                 If LKUserGroupViewModelCollection Is Nothing OrElse LKUserGroupViewModelCollection.VMLK Is Nothing Then
                                 Else
-                                    Dim LKUserGroupViewModel = LKUserGroupViewModelCollection.VMLK.Where(Function(x) x.UserGroup = ItemModel.UserGroup).FirstOrDefault
+                                    Dim LKUserGroupViewModel = LKUserGroupViewModelCollection.VMLK.Where(Function(x) x.ID = ItemModel.UserGroup).FirstOrDefault
                                     If LKUserGroupViewModel Is Nothing Then
                                     Else
                                         LKUserGroupViewModel.LKUserGroupModel = UserGroupModel2
@@ -531,7 +531,7 @@ Public Class UserGroupViewModel
                 ' The row is removed from the local list before the sync delete. If the filtered
                 ' list is then empty, the current row is cleared. Otherwise the selection is reset
                 ' to -1.
-                ViewModel = LKUserGroupViewModelCollection.VMLK.Where(Function(x) x.UserGroup = ItemModel.UserGroup).FirstOrDefault
+                ViewModel = LKUserGroupViewModelCollection.VMLK.Where(Function(x) x.ID = ItemModel.UserGroup).FirstOrDefault
 
                 Dim ViewModelModel = ViewModel?.LKUserGroupModel
                 LKUserGroupViewModelCollection.VMLK.Remove(ViewModel)

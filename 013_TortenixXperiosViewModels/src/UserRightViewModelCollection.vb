@@ -342,7 +342,7 @@ Public Class UserRightViewModelCollection
         NewUserRight.ObjectState = Core.DataEnums.ObjectStateEnum.Original
       End If
 
-      NewUserRight.UserGroup = usergroupchild.UserGroup
+      NewUserRight.UserGroup = usergroupchild.ID
 
       If Me.RootViewModel IsNot Nothing Then
         Me.RootViewModel.UpdateStages += 1

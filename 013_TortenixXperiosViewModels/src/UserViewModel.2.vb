@@ -148,7 +148,7 @@ Partial Public Class UserViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' With no user rule, an empty signature is hidden only while viewing.
                     ' Every other mode shows the field.
-                    If ViewMode = DisplayMode.View Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' VB string equality treats Nothing as equal to "". A missing
                         ' signature, including the Nothing returned when neither ItemModel nor
                         ' LKUserViewModel is set, therefore hides the field in view mode.
@@ -276,7 +276,7 @@ Partial Public Class UserViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' With no user rule, a missing date hides the field only while viewing.
                     ' Every other mode shows it even when empty.
-                    If ViewMode = DisplayMode.View Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         If LastReadIssues Is Nothing Then
                             Return False
                         Else
@@ -380,7 +380,7 @@ Partial Public Class UserViewModel
                     Return True
 
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = DisplayMode.View Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         If LastReadSupportIssues Is Nothing Then
                             Return False
                         Else
@@ -557,7 +557,7 @@ Partial Public Class UserViewModel
                     Return True
 
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = DisplayMode.View Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         If NewLastRead Is Nothing Then
                             Return False
                         Else
@@ -630,7 +630,7 @@ Partial Public Class UserViewModel
                     Return True
 
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = DisplayMode.View Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' Zero counts as empty. In view mode a stored 0 hides the field, the
                         ' same as when no record is loaded and the getter returns 0.
                         If Notifications = 0 Then
@@ -710,7 +710,7 @@ Partial Public Class UserViewModel
                     Return True
 
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = DisplayMode.View Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' Nothing and "" both count as empty here, so in view mode either one
                         ' hides the field.
                         If ReleaseNoteVersion = "" Then
@@ -785,7 +785,7 @@ Partial Public Class UserViewModel
                     Return True
 
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = DisplayMode.View Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' As with Notifications, 0 is the empty value, so a mode stored as 0
                         ' is hidden while viewing.
                         If ScheduleViewMode = 0 Then

@@ -83,7 +83,7 @@ Partial Public Class UserViewModel
                 Case Is = TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' Outside detail view the field is shown even when empty, so it can be
                     ' entered.
-                    If ViewMode = XperiosModule.DataBaseViewModeEnum.ShowDetail Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.ShowDetail Then
                         ' VB compares Nothing equal to "", so in detail view a null theme and
                         ' an empty theme both hide the field.
                         If Theme = "" Then
@@ -166,7 +166,7 @@ Partial Public Class UserViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case Is = TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = XperiosModule.DataBaseViewModeEnum.ShowDetail Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.ShowDetail Then
                         ' Nothing for an Integer is 0, so in detail view a zero interval hides
                         ' the field just as a missing record does.
                         If TimeslotInterval = Nothing Then
@@ -252,7 +252,7 @@ Partial Public Class UserViewModel
                 Case Is = TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' Both branches return True, so UserID is shown unless user code returns
                     ' Hide or a value not handled by the other cases.
-                    If ViewMode = XperiosModule.DataBaseViewModeEnum.ShowDetail Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.ShowDetail Then
                         Return True
                     Else
                         Return True
@@ -326,7 +326,7 @@ Partial Public Class UserViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case Is = TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = XperiosModule.DataBaseViewModeEnum.ShowDetail Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.ShowDetail Then
                         Return True
                     Else
                         Return True
@@ -648,7 +648,7 @@ Partial Public Class UserViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case Is = TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = XperiosModule.DataBaseViewModeEnum.ShowDetail Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.ShowDetail Then
                         ' Area_AreaLK?.AreaDsc gives Nothing when there is no area lookup, and
                         ' Nothing = "" is True in VB, so that case hides the field too.
                         If Area_AreaDsc = "" Then
@@ -688,7 +688,7 @@ Partial Public Class UserViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case Is = TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = XperiosModule.DataBaseViewModeEnum.ShowDetail Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.ShowDetail Then
                         Return True
                     Else
 

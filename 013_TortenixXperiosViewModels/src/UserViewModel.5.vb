@@ -35,8 +35,8 @@ Partial Public Class UserViewModel
                         Dim LKViewModelCollection As LKUserViewModelCollection = Nothing
                         ' The shared lookup list may belong to another record type. Then it stays
                         ' Nothing, and only the sync copy is updated.
-                        If (TypeOf (ConsoleViewModel.DisplayContainerViewModel.LKViewModelCollection) Is LKUserViewModelCollection) Then
-                            LKViewModelCollection = DirectCast(ConsoleViewModel.DisplayContainerViewModel.LKViewModelCollection, LKUserViewModelCollection)
+                        If (TypeOf (XperiosViewModel.ConsoleViewModel.DisplayContainerViewModel.LKViewModelCollection) Is LKUserViewModelCollection) Then
+                            LKViewModelCollection = DirectCast(XperiosViewModel.ConsoleViewModel.DisplayContainerViewModel.LKViewModelCollection, LKUserViewModelCollection)
                         End If
 
                         ' Kept ahead of AcceptAllChanges, because this call branches on the item's
@@ -130,7 +130,7 @@ Partial Public Class UserViewModel
                         End If
                     Else
                         If LKUserViewModelCollection IsNot Nothing AndAlso LKUserViewModelCollection.VMLK IsNot Nothing Then
-                            Dim LKUserViewModel As LKUserViewModel = LKUserViewModelCollection.VMLK.Where(Function(LKItem) LKItem.UserID = Me.UserID).FirstOrDefault()
+                            Dim LKUserViewModel As LKUserViewModel = LKUserViewModelCollection.VMLK.Where(Function(LKItem) LKItem.ID = Me.UserID).FirstOrDefault()
                             If LKUserViewModel IsNot Nothing Then
                                 LKUserViewModel.LKUserModel = LKUserModel
                             End If
@@ -143,7 +143,7 @@ Partial Public Class UserViewModel
             Dim LKUserViewModel As LKUserViewModel = Nothing
 
             If LKUserViewModelCollection IsNot Nothing Then
-                LKUserViewModel = LKUserViewModelCollection.VMLK.Where(Function(LKItem) LKItem.UserID = Me.UserID).FirstOrDefault()
+                LKUserViewModel = LKUserViewModelCollection.VMLK.Where(Function(LKItem) LKItem.ID = Me.UserID).FirstOrDefault()
                 Dim LKUserModel As LKUserModel = LKUserViewModel.LKUserModel
                 LKUserViewModelCollection.VMLK.Remove(LKUserViewModel)
 

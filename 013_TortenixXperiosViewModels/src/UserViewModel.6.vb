@@ -96,7 +96,7 @@ Partial Public Class UserViewModel
             ' failed reply is returned unchanged.
             UserRightViewModelCollection.RefreshCollectionList(DataEnums.SetCurrentRecordEnum.KeepCurrent)
 
-            RetVal = Await AfterUpdateRightsAsync()
+            RetVal = Await MyBase.AfterUpdateProcessUserCodeAsync()
 
             Return RetVal
         Else
@@ -132,7 +132,7 @@ Partial Public Class UserViewModel
 
         Await CheckZendevioStatusAsync()
 
-        Return Await AfterGetItemCompletedAsync()
+        Return Await MyBase.AfterGetItemAsync()
     End Function
 
 

@@ -96,14 +96,14 @@ Partial Public Class UserViewModel
     Dim RecipientEmail As String = ContactViewModel.WorkEmail
     ' Work email is preferred; private email is the fallback.
     If RecipientEmail = "" Then RecipientEmail = ContactViewModel.Email
-    Dim EmailSubject As String = $"Invitation to join the Tortenix {NameOf(Core.LogoType.Xperios)} User Team"
+    Dim EmailSubject As String = $"Invitation to join the Tortenix Xperios User Team"
 
     Using WebLinkProxy As New WebLinkProxy()
 
       ' The random GUID is the link token, keyed to this record and valid for 7 days from local
       ' time now.
       Dim LinkWebLink As New WebLinkModel With {.WebLink = Guid.NewGuid(),
-                                                .WebLinkType = WebLinkModel.WebLinkTypeEnum.User,
+                                                .WebLinkType = CommunicationInfoModel.CommunicationLinkTypeEnum.UserInvite,
                                                 .WebLinkKey = ID,
                                                 .WebLinkInfo = DirectCast(XperiosViewModel.CurrentUserModel, ContactBaseModel).ContactModel.FirstName,
                                                 .ExpiresDateTime = Date.Now.AddDays(7)}
@@ -130,7 +130,7 @@ Partial Public Class UserViewModel
                                                                                                                       Nothing,
                                                                                                                       Nothing,
                                                                                                                       MessageSubstitutionString,
-                                                                                                                      XperiosModuleIDs.User,
+                                                                                                                      CommunicationInfoModel.CommunicationLinkTypeEnum.UserInvite,
                                                                                                                       ID)
 
         RootViewModel.Modified = True

@@ -596,7 +596,7 @@ EndSave:
                         Else
                             If Not (LKVATCodeViewModelCollection Is Nothing) Then
                                 If Not (LKVATCodeViewModelCollection.VMLK Is Nothing) Then
-                                    Dim _LKVATCode As LKVATCodeViewModel = LKVATCodeViewModelCollection.VMLK.Where(Function(VM) VM.VATCode = VATCode).FirstOrDefault
+                                    Dim _LKVATCode As LKVATCodeViewModel = LKVATCodeViewModelCollection.VMLK.Where(Function(VM) VM.ID = VATCode).FirstOrDefault
                                     If Not (_LKVATCode Is Nothing) Then
                                         _LKVATCode.LKVATCodeModel = Res1.Model
                                     End If
@@ -614,7 +614,7 @@ EndSave:
                     ' On delete, the matching entry is removed from the cached list. If the
                     ' filtered list is then empty, the current selection is cleared; otherwise
                     ' the selection index is set to -1.
-                    VMLK = LKVATCodeViewModelCollection.VMLK.Where(Function(VM) VM.VATCode = VATCode).FirstOrDefault
+                    VMLK = LKVATCodeViewModelCollection.VMLK.Where(Function(VM) VM.ID = VATCode).FirstOrDefault
                     Dim _LKVATCode As LKVATCodeModel = VMLK.LKVATCodeModel
                     LKVATCodeViewModelCollection.VMLK.Remove(VMLK)
                     If (LKVATCodeViewModelCollection.VMFilteredLK.Count = 0) Then

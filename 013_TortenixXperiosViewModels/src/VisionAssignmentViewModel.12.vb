@@ -103,7 +103,7 @@ Partial Public Class VisionAssignmentViewModel
     End Function
 
 
-    Public Overrides Async Function GetItemAsync(Optional ByVal IncludeDependantsMask As Integer = Tortenix.Xperios.Core.DataEnums.IncludeDependantsSelectModeEnum.None) As Task(Of ServerReplyContext)
+    Public Overrides Async Function GetItemAsync(Optional ByVal IncludeDependantsMask As Integer = VisionAssignmentDependantEnum.None) As Task(Of ServerReplyContext)
         Dim serverResponse As ServerReplyContext
         serverResponse = Await GetItemAsync(VisionAssignment, IncludeDependantsMask)
 
@@ -111,7 +111,7 @@ Partial Public Class VisionAssignmentViewModel
 
     End Function
 
-    Public Overrides Async Function GetItemAsync(ByVal ID As System.Guid, Optional ByVal IncludeDependantsMask As Integer = Tortenix.Xperios.Core.DataEnums.IncludeDependantsSelectModeEnum.None) As Task(Of ServerReplyContext)
+    Public Overrides Async Function GetItemAsync(ByVal ID As System.Guid, Optional ByVal IncludeDependantsMask As Integer = VisionAssignmentDependantEnum.None) As Task(Of ServerReplyContext)
         ' Stored before any early return so that LoadLinkedTablesAsync and
         ' GetLinkedTablesAsync read the mask requested by this call.
         Me.IncludeDependantsMask = IncludeDependantsMask

@@ -1712,14 +1712,14 @@ Partial Public Class VisionObservationQuestionViewModel
             If Not LookupsLoaded Then LookupsLoaded = Await LoadLookupsAsync()
             BeforeGetItem()
             Dim VisionObservationQuestionProxy = New VisionObservationQuestionProxy(UseMaster:=UseMaster)
-            Dim GetResult = Await VisionObservationQuestionProxy.GetVisionObservationQuestionModelAsync(ID:=ID)
+            Dim GetResult = Await VisionObservationQuestionProxy.GetVisionObservationQuestionModelAsync(VisionObservationQuestion:=ID)
             If GetResult.Success Then
                 ' A successful call with no model becomes a failure with a not-found message.
                 ' ItemModel keeps its previous value in that case.
                 If GetResult.Model Is Nothing Then
                     GetResult.ResultInformation = ""
                     GetResult.Success = False
-                    GetResult.ErrorContext = New ErrorContext(ErrorMessage:=$"VisionObservationQuestion with ID {ID} not found")
+                    GetResult.ErrorContext = New ErrorContext(Message:=$"VisionObservationQuestion with ID {ID} not found")
                     Return GetResult.ToServerReplyContext
                 End If
                 ' ItemModel is assigned before linked tables and the after-get hook run, so both
@@ -1746,7 +1746,7 @@ Partial Public Class VisionObservationQuestionViewModel
         ' After a failure it stays Nothing and the next call tries again.
         Dim GetResult As ServerLKModelReplyContext(Of LKVisionObservationQuestionModel)
         Using VisionObservationQuestionProxy = New VisionObservationQuestionProxy(UseMaster:=UseMaster)
-            GetResult = Await VisionObservationQuestionProxy.VisionObservationQuestionLookupItemAsync(ID:=ID)
+            GetResult = Await VisionObservationQuestionProxy.VisionObservationQuestionLookupItemAsync(VisionObservationQuestion:=ID)
         End Using
         If GetResult.Success Then
             ' The wrapper lets the field getters fall back to the lookup row while ItemModel is
@@ -1834,7 +1834,7 @@ Partial Public Class VisionObservationQuestionViewModel
             ' the model's default archive value.
             VisionObservationQuestionModel.Archive = Me.Archive
             ' The lookup refresh below runs whatever this sync call returns.
-            Dim LKGetResult = Await VisionObservationQuestionProxy.UpdateVisionObservationQuestionToSyncAsync(UpdateSyncInfo:=True, UpdateModel:=VisionObservationQuestionModel)
+            Dim LKGetResult = Await VisionObservationQuestionProxy.UpdateVisionObservationQuestionToSyncAsync(RecordInSync:=True, VisionObservationQuestionModel:=VisionObservationQuestionModel)
             ' Without a collection only the sync update runs, and no cached lookup row is touched.
             If LKVisionObservationQuestionViewModelCollection IsNot Nothing Then
                 ' The lookup row is read back from the server rather than built locally, so the
@@ -1856,7 +1856,7 @@ Partial Public Class VisionObservationQuestionViewModel
                         If LKVisionObservationQuestionViewModelCollection IsNot Nothing AndAlso LKVisionObservationQuestionViewModelCollection.VMLK IsNot Nothing Then
                             ' The first cached row with this key is updated. When none matches,
                             ' the function ends with the cache unchanged.
-                            Dim LKViewModel As LKVisionObservationQuestionViewModel = (From LKRow In LKVisionObservationQuestionViewModelCollection.VMLK Where LKRow.VisionObservationQuestion = Me.VisionObservationQuestion).FirstOrDefault
+                            Dim LKViewModel As LKVisionObservationQuestionViewModel = (From LKRow In LKVisionObservationQuestionViewModelCollection.VMLK Where LKRow.ID = Me.VisionObservationQuestion).FirstOrDefault
                             If LKViewModel Is Nothing Then Exit Function
                             LKViewModel.LKVisionObservationQuestionModel = LKModel
                         End If
@@ -1868,7 +1868,7 @@ Partial Public Class VisionObservationQuestionViewModel
             If LKVisionObservationQuestionViewModelCollection IsNot Nothing Then
                 ' The deleted row is found by key and removed from VMLK, and the selection is
                 ' moved, before the sync delete below is sent.
-                LKViewModel = (From LKRow In LKVisionObservationQuestionViewModelCollection.VMLK Where LKRow.VisionObservationQuestion = Me.VisionObservationQuestion).FirstOrDefault
+                LKViewModel = (From LKRow In LKVisionObservationQuestionViewModelCollection.VMLK Where LKRow.ID = Me.VisionObservationQuestion).FirstOrDefault
                 Dim LKModel = LKViewModel.LKVisionObservationQuestionModel
                 LKVisionObservationQuestionViewModelCollection.VMLK.Remove(LKViewModel)
                 ' If the filtered view is now empty the current row is cleared. Otherwise the
@@ -1881,7 +1881,7 @@ Partial Public Class VisionObservationQuestionViewModel
             End If
             ' The sync delete goes out after the cached list has changed. It is keyed by this
             ' record's VisionObservationQuestion value, and its result is held but not inspected.
-            Dim LKGetResult = Await VisionObservationQuestionProxy.DeleteVisionObservationQuestionToSyncAsync(UpdateSyncInfo:=True, ID:=Me.VisionObservationQuestion)
+            Dim LKGetResult = Await VisionObservationQuestionProxy.DeleteVisionObservationQuestionToSyncAsync(RecordInSync:=True, VisionObservationQuestion:=Me.VisionObservationQuestion)
         End If
     End Function
 
@@ -1894,10 +1894,10 @@ Partial Public Class VisionObservationQuestionViewModel
             ' collection. No cached row is added, replaced or removed.
             Dim VisionObservationQuestionModel As VisionObservationQuestionModel = New VisionObservationQuestionModel With {.VisionObservationQuestion = Me.VisionObservationQuestion, .VisionObservationQuestionDsc = Me.VisionObservationQuestionDsc, .VisionObservationQuestionNo = Me.VisionObservationQuestionNo, .VisionObservationCategory = Me.VisionObservationCategory, .QuestionExplanation = Me.QuestionExplanation, .Answer1 = Me.Answer1, .Answer2 = Me.Answer2, .Answer3 = Me.Answer3, .Answer4 = Me.Answer4, .Answer5 = Me.Answer5, .Answer6 = Me.Answer6, .Answer7 = Me.Answer7, .Answer8 = Me.Answer8, .Answer1Points = Me.Answer1Points, .Answer2Points = Me.Answer2Points, .Answer3Points = Me.Answer3Points, .Answer4Points = Me.Answer4Points, .Answer5Points = Me.Answer5Points, .Answer6Points = Me.Answer6Points, .Answer7Points = Me.Answer7Points, .Answer8Points = Me.Answer8Points}
             VisionObservationQuestionModel.Archive = Me.Archive
-            Dim LKGetResult = Await VisionObservationQuestionProxy.UpdateVisionObservationQuestionToSyncAsync(UpdateSyncInfo:=True, UpdateModel:=VisionObservationQuestionModel)
+            Dim LKGetResult = Await VisionObservationQuestionProxy.UpdateVisionObservationQuestionToSyncAsync(RecordInSync:=True, VisionObservationQuestionModel:=VisionObservationQuestionModel)
         ElseIf ItemModel.WasDeleted Then
             ' The delete is keyed by VisionObservationQuestion, and its result is not examined.
-            Dim LKGetResult = Await VisionObservationQuestionProxy.DeleteVisionObservationQuestionToSyncAsync(UpdateSyncInfo:=True, ID:=Me.VisionObservationQuestion)
+            Dim LKGetResult = Await VisionObservationQuestionProxy.DeleteVisionObservationQuestionToSyncAsync(RecordInSync:=True, VisionObservationQuestion:=Me.VisionObservationQuestion)
         End If
     End Function
 

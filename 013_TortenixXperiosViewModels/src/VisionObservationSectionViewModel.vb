@@ -786,7 +786,7 @@ Partial Public Class VisionObservationSectionViewModel
                             Await LKVisionObservationSectionViewModelCollection.SetCurrentLKViewModelAsync(LKVisionObservationSection)
                         End If
                     ElseIf LKVisionObservationSectionViewModelCollection IsNot Nothing AndAlso LKVisionObservationSectionViewModelCollection.VMLK IsNot Nothing Then
-                        Dim item As LKVisionObservationSectionViewModel = LKVisionObservationSectionViewModelCollection.VMLK.Where(Function(x) x.VisionObservationSection = VisionObservationSection).FirstOrDefault
+                        Dim item As LKVisionObservationSectionViewModel = LKVisionObservationSectionViewModelCollection.VMLK.Where(Function(x) x.ID = VisionObservationSection).FirstOrDefault
                         If item IsNot Nothing Then item.LKVisionObservationSectionModel = lkmodel
                     End If
                 End If
@@ -794,7 +794,7 @@ Partial Public Class VisionObservationSectionViewModel
         ElseIf ItemModel.WasDeleted Then
             Dim lkvm As LKVisionObservationSectionViewModel = Nothing
             If LKVisionObservationSectionViewModelCollection IsNot Nothing Then
-                lkvm = LKVisionObservationSectionViewModelCollection.VMLK.Where(Function(x) x.VisionObservationSection = VisionObservationSection).FirstOrDefault()
+                lkvm = LKVisionObservationSectionViewModelCollection.VMLK.Where(Function(x) x.ID = VisionObservationSection).FirstOrDefault()
                 Dim lkmodel As LKVisionObservationSectionModel = lkvm.LKVisionObservationSectionModel
                 LKVisionObservationSectionViewModelCollection.VMLK.Remove(lkvm)
                 ' If the removal leaves no visible entry, the current item is cleared. Otherwise

@@ -400,7 +400,7 @@ Public Class VisionObservationViewModel
                                 If Not LKVisionObservationViewModelCollection.VMLK Is Nothing Then
                                     ' Only the first row with the same code is updated, in place,
                                     ' so view models bound to that row stay valid.
-                                    Dim VM = LKVisionObservationViewModelCollection.VMLK.Where(Function(Item) Item.VisionObservation = Me.VisionObservation).FirstOrDefault
+                                    Dim VM = LKVisionObservationViewModelCollection.VMLK.Where(Function(Item) Item.ID = Me.VisionObservation).FirstOrDefault
                                     If Not VM Is Nothing Then
                                         VM.LKVisionObservationModel = LKModel
                                     End If
@@ -414,7 +414,7 @@ Public Class VisionObservationViewModel
             'Remove record from LK View Models that are showing the modified VisionObservation
             Dim RemovedLKViewModel As LKVisionObservationViewModel = Nothing
             If Not LKVisionObservationViewModelCollection Is Nothing Then
-                RemovedLKViewModel = LKVisionObservationViewModelCollection.VMLK.Where(Function(Item) Item.VisionObservation = Me.VisionObservation).FirstOrDefault
+                RemovedLKViewModel = LKVisionObservationViewModelCollection.VMLK.Where(Function(Item) Item.ID = Me.VisionObservation).FirstOrDefault
                 Dim RemovedLKModel = RemovedLKViewModel.LKVisionObservationModel
                 LKVisionObservationViewModelCollection.VMLK.Remove(RemovedLKViewModel)
 

@@ -408,15 +408,15 @@ Public Class ZendevioContactViewModel
         End Get
     End Property
 
-    Public Property Country As Core.Culture.Country
+    Public Property Country As Culture.Country
         Get
             If IsDesignMode Then Return Nothing
             If ZendevioContactModel Is Nothing Then Return Nothing
             ' Resolves the stored three-letter code against ZendevioCountryList. A code missing
             ' from that list reads as Nothing.
-            Return Core.Culture.ZendevioCountryList.FirstOrDefault(Function(x) x.Country3Code = ZendevioContactModel.CountryCode)
+            Return Culture.ZendevioCountryList.FirstOrDefault(Function(x) x.Country3Code = ZendevioContactModel.CountryCode)
         End Get
-        Set(value As Core.Culture.Country)
+        Set(value As Culture.Country)
             ' Nothing is ignored, so the country cannot be cleared through this property.
             If value IsNot Nothing Then
                 ' Writes the code straight onto the model, so choosing the same country again
@@ -1025,15 +1025,15 @@ Public Class ZendevioContactViewModel
     End Property
 
 
-    Public Property Nationality As Core.Culture.Nationality
+    Public Property Nationality As Culture.Nationality
         Get
             If IsDesignMode Then Return Nothing
             If ZendevioContactModel Is Nothing Then Return Nothing
             ' Resolves the stored NationalityCode against ZendevioNationalityList. Unknown codes
             ' read as Nothing.
-            Return Core.Culture.ZendevioNationalityList.FirstOrDefault(Function(x) x.NationalityCode = ZendevioContactModel.NationalityCode)
+            Return Culture.ZendevioNationalityList.FirstOrDefault(Function(x) x.NationalityCode = ZendevioContactModel.NationalityCode)
         End Get
-        Set(value As Core.Culture.Nationality)
+        Set(value As Culture.Nationality)
             If value IsNot Nothing Then
                 ' Writes the code directly and raises only NationalityCode_Formatted, marking both
                 ' the model and this view model as modified.
@@ -1119,16 +1119,16 @@ Public Class ZendevioContactViewModel
         End Get
     End Property
 
-    Public Property Language As Core.Culture.Language
+    Public Property Language As Culture.Language
         Get
             If IsDesignMode Then Return Nothing
             If ZendevioContactModel Is Nothing Then Return Nothing
             ' Resolved against ZendevioSupportedLanguageList, while FirstLanguage uses
             ' ZendevioLanguageList. A code present in only one of these lists resolves in only
             ' that property.
-            Return Core.Culture.ZendevioSupportedLanguageList.FirstOrDefault(Function(x) x.Language2Code = ZendevioContactModel.LanguageCode)
+            Return Culture.ZendevioSupportedLanguageList.FirstOrDefault(Function(x) x.Language2Code = ZendevioContactModel.LanguageCode)
         End Get
-        Set(value As Core.Culture.Language)
+        Set(value As Culture.Language)
             If value IsNot Nothing Then
                 ' Nothing is ignored. The stored value is the two-letter code of the chosen entry.
                 ZendevioContactModel.LanguageCode = value.Language2Code
@@ -1186,15 +1186,15 @@ Public Class ZendevioContactViewModel
     End Property
 
 
-    Public Property FirstLanguage As Core.Culture.Language
+    Public Property FirstLanguage As Culture.Language
         Get
             If IsDesignMode Then Return Nothing
             If ZendevioContactModel Is Nothing Then Return Nothing
             ' Resolved against ZendevioLanguageList, which is a different list from the one the
             ' Language property uses.
-            Return Core.Culture.ZendevioLanguageList.FirstOrDefault(Function(x) x.Language2Code = ZendevioContactModel.FirstLanguageCode)
+            Return Culture.ZendevioLanguageList.FirstOrDefault(Function(x) x.Language2Code = ZendevioContactModel.FirstLanguageCode)
         End Get
-        Set(value As Core.Culture.Language)
+        Set(value As Culture.Language)
             If value IsNot Nothing Then
                 ZendevioContactModel.FirstLanguageCode = value.Language2Code
                 RaisePropertyChanged("FirstLanguageCode_Formatted")

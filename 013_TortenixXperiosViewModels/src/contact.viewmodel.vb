@@ -16,7 +16,7 @@ Partial Public Class ContactViewModel
                 ' takes this path rather than the 32 path.
                 If (Me.ContactCategory And 8) Then
                     'Just a user
-                    Dim Reply1 = Await Me.DeleteItemAsync(RecordCardDsc, True)
+                    Dim Reply1 = Await MyBase.DeleteAsync(RecordCardDsc, True)
                     If (Reply1.Success) Then
                         ' The cascade runs only when the contact delete succeeded and the contact
                         ' is now deleted or archived. Otherwise the linked roles are left
@@ -46,7 +46,7 @@ Partial Public Class ContactViewModel
                     Return Reply1
 
                 ElseIf (Me.ContactCategory = 16) Then
-                    Dim Reply1 = Await Me.DeleteItemAsync(RecordCardDsc, True)
+                    Dim Reply1 = Await MyBase.DeleteAsync(RecordCardDsc, True)
                     If (Reply1.Success) Then
                         If (Me.ItemModel.IsDeleted OrElse Me.Archive) Then
                             If (Me.CentreViewModel.Archive = False) Then
@@ -60,7 +60,7 @@ Partial Public Class ContactViewModel
                     Return Reply1
 
                 ElseIf (Me.ContactCategory = 32) Then
-                    Dim Reply1 = Await Me.DeleteItemAsync(RecordCardDsc, True)
+                    Dim Reply1 = Await MyBase.DeleteAsync(RecordCardDsc, True)
                     If (Reply1.Success) Then
                         If (Me.ItemModel.IsDeleted OrElse Me.Archive) Then
                             If (Me.TeacherViewModel.Archive = False) Then
@@ -74,7 +74,7 @@ Partial Public Class ContactViewModel
                     Return Reply1
 
                 ElseIf (Me.ContactCategory = 1) Then
-                    Dim Reply1 = Await Me.DeleteItemAsync(RecordCardDsc, True)
+                    Dim Reply1 = Await MyBase.DeleteAsync(RecordCardDsc, True)
                     If (Reply1.Success) Then
                         If (Me.ItemModel.IsDeleted OrElse Me.Archive) Then
                             If (Me.UserViewModel.Archive = False) Then
@@ -91,7 +91,7 @@ Partial Public Class ContactViewModel
                         OrElse (Me.ContactCategory = 514) Then
 
                     'Just a marketing person - or (School Booker AND marketing)
-                    Dim Reply1 = Await Me.DeleteItemAsync(RecordCardDsc, True)
+                    Dim Reply1 = Await MyBase.DeleteAsync(RecordCardDsc, True)
                     If (Reply1.Success) Then
                         If (Me.ItemModel.IsDeleted OrElse Me.Archive) Then
                             ' This branch removes both the pupil role and, if one exists, the
@@ -117,7 +117,7 @@ Partial Public Class ContactViewModel
                         OrElse (Me.ContactCategory = 64 + Me.ContactCategory = 2) Then
 
                     'Just a booker or just a debtor
-                    Dim Reply1 = Await Me.DeleteItemAsync(RecordCardDsc, True)
+                    Dim Reply1 = Await MyBase.DeleteAsync(RecordCardDsc, True)
                     If (Reply1.Success) Then
                         If (Me.ItemModel.IsDeleted OrElse Me.Archive) Then
                             If (Me.BookerViewModel.Archive = False) Then
@@ -137,7 +137,7 @@ Partial Public Class ContactViewModel
                     Return Reply1
 
                 ElseIf (Me.ContactCategory = 16384) Then
-                    Dim Reply1 = Await Me.DeleteItemAsync(RecordCardDsc, True)
+                    Dim Reply1 = Await MyBase.DeleteAsync(RecordCardDsc, True)
                     If (Reply1.Success) Then
                         If (Me.ItemModel.IsDeleted OrElse Me.Archive) Then
                             If (Me.RepairerViewModel.Archive = False) Then
@@ -205,7 +205,7 @@ Partial Public Class ContactViewModel
                         }
                     Else
                         'Is OK to delete
-                        Dim Reply1 = Await Me.DeleteItemAsync(RecordCardDsc, True)
+                        Dim Reply1 = Await MyBase.DeleteAsync(RecordCardDsc, True)
                         Me.RaisePropertyChanged("TabIconColour")
                         Return Reply1
                     End If
@@ -214,14 +214,14 @@ Partial Public Class ContactViewModel
 
             Else
                 'Contact is a Contact TYPE
-                Dim Reply = Await Me.DeleteItemAsync(RecordCardDsc, True)
+                Dim Reply = Await MyBase.DeleteAsync(RecordCardDsc, True)
                 Me.RaisePropertyChanged("TabIconColour")
                 Return Reply
             End If
 
         Else
             'This is called from any other form (not the contact form).
-            Dim Reply = Await Me.DeleteItemAsync(RecordCardDsc, True)
+            Dim Reply = Await MyBase.DeleteAsync(RecordCardDsc, True)
             Me.RaisePropertyChanged("TabIconColour")
             Return Reply
         End If

@@ -295,7 +295,8 @@ Public Class CoreFunctions
 
   Public Shared Function GetEnumList(Of T)() As List(Of KeyValuePair(Of T, String))
     Dim EnumList As New List(Of KeyValuePair(Of T, String))
-    Dim VT As Array = [Enum].GetValues(GetType(T))
+    ' An alias shares its member's value and is listed once.
+    Dim VT = [Enum].GetValues(GetType(T)).Cast(Of Object)().Distinct()
 
     For Each item As Object In VT
       Dim Val As String = EnumExtensions.GetEnumDescription(item)

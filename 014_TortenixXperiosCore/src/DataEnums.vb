@@ -2,6 +2,7 @@ Public Class DataEnums
     Public Enum DistributionTypeEnum
         Production = 0
         Staging = 1
+        StagingDistribution = Staging
     End Enum
     Public Enum DataMgrInstanceEnum
         ''' <summary>
@@ -57,6 +58,7 @@ Public Class DataEnums
         ' dropped from the list.
         DeletedEnum = Deleted
         DeleteNew = Deleted
+        ToBeDeleted = Deleted
         ' Callers' spellings of Added: a record not yet saved, which has no stored row to read.
         Created = Added
         Create = Added
@@ -72,16 +74,52 @@ Public Class DataEnums
         ' Callers' spellings of Modified.
         Amended = Modified
         Updated = Modified
+        Update = Modified
         ' Callers' spellings of Deleted: entries kept in the list but left out of processing.
         LogicalDelete = Deleted
         MarkedForDelete = Deleted
         Removed = Deleted
+        ' The sign-in's spelling of Unchanged.
+        NoChange = Unchanged
+        ' Further callers' spellings: a record not yet saved; rows dropped after AcceptAllChanges;
+        ' a deleted row restored to its unchanged state.
+        [New] = Added
+        DeleteRequired = Deleted
+        Archived = Deleted
+        Original = Unchanged
+        ' The view models' further spellings: a row to insert, to update (a session waiting to be
+        ' ended is a changed row), to delete, or clean again.
+        Add = Added
+        DB_Insert = Added
+        DBNew = Added
+        DataRowObjectState_Insert = Added
+        Changed = Modified
+        DataRowObjectState_Update = Modified
+        ReadyToBeSaved = Modified
+        Clean = Unchanged
+        Unmodified = Unchanged
+        Delete = Deleted
+        DataRowObjectState_Delete = Deleted
+        DeletePending = Deleted
+        EntityDeleted = Deleted
+        IsDeleted = Deleted
+        Removal = Deleted
+        ' Further spellings: archived rows as deleted ones, unposted ledger rows and dirty new rows as added,
+        ' a restored (undeleted) row as unchanged.
+        Archive = Deleted
+        DeletedNew = Deleted
+        ObjectIsDeleted = Deleted
+        DirtyNew = Added
+        AwaitingPost = Added
+        Undeleted = Unchanged
     End Enum
     ''' <summary>Determines what records are updated when a major data update is undertaken</summary>
     Public Enum SyncSplitModeEnum
         ' The cache sync asks for no split: the full update. Declared before Full, so that the
         ' shared value still reads back as Full in the sync call's query string.
         None = 0
+        ' The database manager's cache sync spells the same full update Tasks.
+        Tasks = 0
         ''' <summary>Full update</summary>
         Full = 0
 
@@ -447,6 +485,24 @@ Public Class DataEnums
         TestData = XperiosAccount
         TortenixSubscriberContent = XperiosAccount
         Customer = CustomerPrivateAccount
+        ' The console's welcome images (QuickLaunchStore) and release notes (Marketing) are the program's own content.
+        QuickLaunchStore = XperiosAccount
+        Marketing = XperiosAccount
+        ' The image manager names the program's storage account; issue attachments are the customer's own documents.
+        xperiosstorage = XperiosAccount
+        Document = CustomerPrivateAccount
+        ' The system manager, portal parameters and remission evidence name the program's account
+        ' (Production, API, Xperios, its media and portal content); public images go to the
+        ' customer's public account.
+        Production = XperiosAccount
+        API = XperiosAccount
+        Xperios = XperiosAccount
+        MediaStore = XperiosAccount
+        PortalContent = XperiosAccount
+        ContainerPublicAccess = CustomerPublicAccount
+        ' The library items name the customer's two accounts after the product.
+        TortenixCustomer = CustomerPrivateAccount
+        TortenixCustomerPublic = CustomerPublicAccount
     End Enum
 
     Public Enum BlobCreateOptionEnum
@@ -457,6 +513,14 @@ Public Class DataEnums
         Overwrite = CreateAsPrivate
         ReplaceIfExists = CreateAsPrivate
         ReplaceAlways = CreateAsPrivate
+        ' A new issue attachment, saved under a fresh name in the customer's private container.
+        FailIfExists = CreateAsPrivate
+        ' Further spellings of a save that creates the private container where it is missing;
+        ' a save to the public account creates it public.
+        CreateOrOverride = CreateAsPrivate
+        CreateNewOrUpdate = CreateAsPrivate
+        ReplaceItem = CreateAsPrivate
+        NoOverwrite = CreateAsPublic
     End Enum
 
     Public Enum PaymentProviderEnum

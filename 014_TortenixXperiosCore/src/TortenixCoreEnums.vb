@@ -1468,6 +1468,8 @@ Public Class TortenixCoreEnums
         SmartSearch = SearchMode
         UpdateableView = EditMode
         ShowDetail = ViewMode
+        ' The form item's spelling of the lookup screen.
+        ShowLookup = LookupMode
         AddFromZoom = LookupMode
         DesignView = DesignMode
         SearchHidden = SearchMode
@@ -1855,16 +1857,21 @@ Public Class TortenixCoreEnums
         Read = ViewModeEnum.ViewMode
     End Enum
 
+    ''' <summary>
+    ''' The licensed modules as bits of ConfigurationModel.Modules (see ConfigurationViewModel's
+    ''' Modules_Formatted): the console's licence check tests each with And.
+    ''' </summary>
     Public Enum MenuItemModulesEnum
-        AppraisalModule = 0
-        AuditionModule = 1
-        EncoreModule = 2
-        GroupModule = 3
-        MeritModule = 4
-        RapportModule = 5
-        ResourceModule = 6
-        StudyModule = 7
-        TuitionModule = 8
+        TuitionModule = 1
+        ResourceModule = 2
+        GroupModule = 4
+        ' Merit is the exams module, Encore the events module.
+        MeritModule = 8
+        AuditionModule = 16
+        EncoreModule = 32
+        RapportModule = 64
+        AppraisalModule = 128
+        StudyModule = 256
     End Enum
 
     Public Enum MenuSizeEnum
@@ -2035,6 +2042,11 @@ Public Class TortenixCoreEnums
         Resources = 6
         SchoolTuition = 7
         Study = 8
+        ' The withdrawal notices' spellings; direct (one-to-one and small group) tuition is the centre's own.
+        ExamSession = Examinations
+        Group = GroupMembership
+        [Event] = EventDetails
+        DirectTuition = CentreTuition
     End Enum
 
     Public Enum ServiceTypeTypeEnum
@@ -2103,6 +2115,9 @@ Public Class TortenixCoreEnums
         WrongColour = 58
         Yellow = 59
         Yellow_Dark = 60
+        ' The resource assignment icon's names.
+        None = Transparent
+        Teal = BlueGreen1
     End Enum
 
     Public Enum StatusType

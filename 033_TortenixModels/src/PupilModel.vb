@@ -6,7 +6,7 @@ Imports System.Runtime.Serialization
 ''' and a _Modified flag, as they are saved only when written.
 ''' </summary>
 Public Class PupilModel
-    Inherits Xperios.Core.RecordCardBaseModel
+    Inherits ContactBaseModel
 
 #Region "Model Properties"
 
@@ -150,6 +150,29 @@ Public Class PupilModel
             Return Me.PupilID
         End Get
     End Property
+
+#End Region
+
+#Region "School year"
+
+    ''' <summary>
+    ''' V5 keeps only the school year's start month in its configuration, so the academic year
+    ''' is taken to start in that month and pupils to start Reception in the year they turn
+    ''' five, as in England; the count itself is the current program's
+    ''' (Xperios.Models.PupilModel.SchoolYear), -9 where it can't be placed.
+    ''' </summary>
+    Public Shared Function SchoolYear(StartSchoolYearMonth As Byte, DOB As Date?, SchoolYearOffset As Integer) As Integer
+        Return Xperios.Models.PupilModel.SchoolYear(StartSchoolYearMonth, StartSchoolYearMonth, DOB, SchoolYearOffset, 5)
+    End Function
+
+    ''' <summary>
+    ''' The school year as shown: Nursery, Reception or the year number, with the English labels
+    ''' of the current program's SchoolYearDsc; V5's configuration names its culture but no
+    ''' education system.
+    ''' </summary>
+    Public Shared Function SchoolYearDsc(CultureCode As String, StartSchoolYearMonth As Byte, DOB As Date?, SchoolYearOffset As Integer) As String
+        Return Xperios.Models.PupilModel.SchoolYearDsc(Xperios.Models.ConfigurationModel.EducationSystemEnum.English, StartSchoolYearMonth, StartSchoolYearMonth, 5, DOB, SchoolYearOffset)
+    End Function
 
 #End Region
 

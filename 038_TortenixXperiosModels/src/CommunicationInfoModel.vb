@@ -21,6 +21,8 @@ Public Class CommunicationInfoModel
         CentreDirectTuitionWithDrawal = 100012
         SchoolDirectTuitionWithDrawal = 100013
         ContactInvite = 100014
+        ' The portal invitation's spelling of the same link.
+        WebLinkPaywall = ContactInvite
         PupilActivityTransfer = 100017
         InvoicePosted = 100018
         NewOnlineTrainingAvailable = 100019

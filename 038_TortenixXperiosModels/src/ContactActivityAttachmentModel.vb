@@ -44,6 +44,11 @@ Private _ContactActivityAttachment As System.Guid = System.Guid.NewGuid
       Me._Attachment = value
     End Set
   End Property
+  ' Load state of the attachment bytes that the V5 view models read on demand: _Read once
+  ' loaded, _Reading while a load runs, _Modified once edited. Client-side only.
+  Public Property Attachment_Modified As Boolean = False
+  Public Property Attachment_Read As Boolean = False
+  Public Property Attachment_Reading As Boolean = False
 
   ''' <summary>
   ''' This defaults to Guid.Empty, so the attachment belongs to no activity until the caller sets

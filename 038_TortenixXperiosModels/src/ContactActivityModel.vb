@@ -111,6 +111,17 @@ Public Class ContactActivityModel
         <Description("Letter Sent")> LetterSent = 8
         <Description("Letter Received")> LetterReceived = 9
 
+        ' The view models' spellings: a sent email, a phone call, and texts (SMS, pages, delivery
+        ' and marketing texts) sent from the program.
+        Email = EmailSent
+        Phone = PhoneCall
+        SMS = Textsent
+        TextMessage = Textsent
+        SendSMS = Textsent
+        DeliverySMS = Textsent
+        SMSMarketing = Textsent
+        Page = Textsent
+
     End Enum
 
     ''' <summary>

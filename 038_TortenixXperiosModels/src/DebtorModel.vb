@@ -347,6 +347,11 @@ Public Class DebtorModel
     ''' </summary>
     <DataMember> Public Property DebtorStatus As String
 
+    ''' <summary>
+    ''' V5's allowance flag and archive date, as in its syncDebtorModel.
+    ''' </summary>
+    <DataMember> Public Property DebtAllowance As Boolean
+    <DataMember> Public Property ArchivedDate As Date?
     <DataMember> Public Property DebtAllowanceDate As Date?
 
     <DataMember> Public Property DebtAllowanceNotes As String

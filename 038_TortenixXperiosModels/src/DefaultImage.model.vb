@@ -162,6 +162,14 @@ Public Class DefaultImageModel
         <ComponentModel.Description("Exam Session")> ExamSessionImage = 5
         <ComponentModel.Description("Group")> GroupImage = 6
         <ComponentModel.Description("Activity Section")> ActivitySectionImage = 7
+        ' The resource group screen's name for no image type.
+        Unspecified = None
+        ' The system manager's names: the activities' default images, and the groups'.
+        NormalDefaultImage = ActivityImage
+        Group = GroupImage
+        ' The exam session and event screens' names for their image types.
+        ExamSession = ExamSessionImage
+        DefaultEventImage = EventImage
     End Enum
 
 #End Region

@@ -7,6 +7,9 @@ Public Enum ReportDisciplineDependantEnum
     None = 0 'No Dependancies
     ReportDisciplineCommentModel = 1 'Dependant Table
     ReportDisciplineTechniqueModel = 2 'Dependant Table
+    ' The report discipline screen's names.
+    ReportDisciplineComment = ReportDisciplineCommentModel
+    ReportDisciplineTechnique = ReportDisciplineTechniqueModel
 End Enum
 
 Public Enum ReportCommentCategoryDependantEnum
@@ -45,6 +48,13 @@ Public Enum TeacherContractDependantEnum
     TeacherPayScaleModel = 1 'Dependant Table
     TeacherContractFTEModel = 2 'Dependant Table
     TeacherContractAgreementModel = 4 'Dependant Table
+    ' The view models' spellings of the same tables.
+    PayScales = TeacherPayScaleModel
+    FTEs = TeacherContractFTEModel
+    Agreements = TeacherContractAgreementModel
+    IncludeChildColTeacherPayScaleModels = TeacherPayScaleModel
+    IncludeChildColTeacherContractFTEModels = TeacherContractFTEModel
+    IncludeChildColTeacherContractAgreementModels = TeacherContractAgreementModel
 End Enum
 
 Public Enum StudyDependantEnum
@@ -114,6 +124,9 @@ End Enum
 Public Enum TortenixFormDependantEnum
     None = 0 'No Dependancies
     TortenixFormItemModel = 1 'Dependant Table
+    ' The form view model's spellings: its item list, and the base's default mask (none).
+    TortenixFormItemList = TortenixFormItemModel
+    Default_ = None
 End Enum
 
 Public Enum BookingDependantEnum
@@ -197,12 +210,17 @@ End Enum
 Public Enum ServiceTypeDependantEnum
     None = 0 'No Dependancies
     ReportPeriodModel = 1 'Dependant Table
+    ' The service type screen's name for its report periods area.
+    AreaIncluded = ReportPeriodModel
 End Enum
 
 Public Enum ProspectusItemDependantEnum
     None = 0 'No Dependancies
     ProspectusItemSubjectModel = 1 'Dependant Table
     ProspectusItemLanguageModel = 2 'Dependant Table
+    ' The prospectus item collection's names for the two dependant tables.
+    Subjects = ProspectusItemSubjectModel
+    Languages = ProspectusItemLanguageModel
 End Enum
 
 Public Enum GroupDependantEnum

@@ -182,6 +182,24 @@ Public Class EventModel
     <DataMember>
     Public Property EvidenceDsc As String = ""
 
+    ' Load state of the long text fields that the V5 record cards read on demand: _Read once
+    ' loaded, _Reading while a load runs, _Modified once edited. Client-side only.
+    Public Property FullDsc_Modified As Boolean = False
+    Public Property FullDsc_Read As Boolean = False
+    Public Property FullDsc_Reading As Boolean = False
+    Public Property Audience_Modified As Boolean = False
+    Public Property Audience_Read As Boolean = False
+    Public Property Audience_Reading As Boolean = False
+    Public Property MinimumRequirements_Modified As Boolean = False
+    Public Property MinimumRequirements_Read As Boolean = False
+    Public Property MinimumRequirements_Reading As Boolean = False
+    Public Property Instructions_Modified As Boolean = False
+    Public Property Instructions_Read As Boolean = False
+    Public Property Instructions_Reading As Boolean = False
+    Public Property EvidenceDsc_Modified As Boolean = False
+    Public Property EvidenceDsc_Read As Boolean = False
+    Public Property EvidenceDsc_Reading As Boolean = False
+
     <DataMember>
     Public Property PrimaryTeacherID As Guid?
 

@@ -207,6 +207,21 @@ Public Class ExamSessionModel
         End Set
     End Property
 
+    ' Load state of the long text fields that the V5 record cards read on demand: _Read once
+    ' loaded, _Reading while a load runs, _Modified once edited. Client-side only.
+    Public Property FullDsc_Modified As Boolean = False
+    Public Property FullDsc_Read As Boolean = False
+    Public Property FullDsc_Reading As Boolean = False
+    Public Property Audience_Modified As Boolean = False
+    Public Property Audience_Read As Boolean = False
+    Public Property Audience_Reading As Boolean = False
+    Public Property MinimumRequirements_Modified As Boolean = False
+    Public Property MinimumRequirements_Read As Boolean = False
+    Public Property MinimumRequirements_Reading As Boolean = False
+    Public Property Instructions_Modified As Boolean = False
+    Public Property Instructions_Read As Boolean = False
+    Public Property Instructions_Reading As Boolean = False
+
     <DataMember>
     Public Property LedgerCode As Guid
         Get
@@ -406,6 +421,12 @@ Public Class ExamSessionModel
             _CertificateCost = value
         End Set
     End Property
+
+    ''' <summary>
+    ''' The session's entry cost (V5's field, as in its syncExamSessionModel).
+    ''' </summary>
+    <DataMember>
+    Public Property Cost As Decimal = 0
 
     <DataMember>
     Public Property ExamSessionTimeSlotModels As List(Of ExamSessionTimeSlotModel)

@@ -46,6 +46,14 @@ Public Class IssueEventModel
     Public Property RaisedByZendevioID As Guid? = Nothing
 
     ''' <summary>
+    ''' The author of the event as V5 records it (its syncIssueEventModel's fields).
+    ''' </summary>
+    <DataMember>
+    Public Property AuthorZendevioID As Guid = Guid.Empty
+    <DataMember>
+    Public Property AuthorName As String = ""
+
+    ''' <summary>
     ''' The name of the user that created the event.
     ''' </summary>
     <DataMember>

@@ -138,6 +138,12 @@ Public Class IssueModel
     Public Property AllocatedToContactID As Guid?
 
     ''' <summary>
+    ''' The Zendevio user the issue is allocated to (V5's field, as in its syncIssueModel).
+    ''' </summary>
+    <DataMember>
+    Public Property AllocatedToZendevioID As Guid?
+
+    ''' <summary>
     ''' User Rating
     ''' </summary>
     <DataMember>

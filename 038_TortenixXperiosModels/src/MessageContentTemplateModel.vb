@@ -543,6 +543,16 @@ Public Class MessageContentTemplateModel
         ZendevioInvitation = IndividualInvite
         OrganisationZendevioInvitation = OrganisationInvite
         EmailBody = RequestSLASigning
+        ' The communications screen's own templates and free text are the generic type; the ledger's
+        ' schedule change notices are the amended schedule email, its invoice text the invoice link.
+        Communications = Generic
+        MessageContentUI = Generic
+        TextContent = Generic
+        UserInvitation = UserInvite
+        ZendevioInvitationTemplate = IndividualInvite
+        PaymentScheduleDisabled = ScheduledPaymentAmended
+        ScheduleChangedForTransaction = ScheduledPaymentAmended
+        SendInvoiceViaText = InvoiceLink
 
     End Enum
 

@@ -24,6 +24,11 @@ Public Class ResourceModel
     <DataMember()>
     Public Property ResourceDsc As String
     ''' <summary>
+    ''' What the resource is used for (V5's field, as in its syncResourceModel)
+    ''' </summary>
+    <DataMember()>
+    Public Property ResourceFunction As String = ""
+    ''' <summary>
     ''' Reference ID of the resource
     ''' </summary>
     <DataMember()>
@@ -316,6 +321,9 @@ Public Class ResourceModel
         ''' The resource has been sent to the teacher
         ''' </summary>
         <System.ComponentModel.Description("With Teacher")> WithTeacher = 4
+        ' The resource screen's names: back from repair, and sent for repair.
+        Ready = Available
+        Repairing = InRepair
     End Enum
     ''' <summary>
     ''' Returns the statements in the order they must run: the table first, then its indexes,

@@ -28,6 +28,8 @@ Public Class ServiceTypeModel
     ''' the constructor picks StartASAP.
     ''' </summary>
     Public Enum StartDateOptionEnum
+        ' No start option set; the options are flags tested with And.
+        None = 0
         <Description("Start ASAP")>
         StartASAP = 1
         <Description("Start of Term or Half Term")>
@@ -46,6 +48,8 @@ Public Class ServiceTypeModel
         Groups
         <Description("List")>
         List
+        ' The service type screen's default when a category is chosen.
+        Average = Individual
     End Enum
 
     ''' <summary>
@@ -133,6 +137,67 @@ Public Class ServiceTypeModel
         Resources = PupilResourceHire
         VenueSpace = PupilResourceHire
         Equipment = OrganisationResourceHire
+        ' The activity, activity plan and hire list screens' names.
+        EventService = Events
+        GroupService = GroupMembership
+        GroupTutor = GroupMembership
+        HireService = PupilResourceHire
+        Tuitionfee = CentreDirectTuition
+        StandardTuition = CentreDirectTuition
+        HourlyTuition = Centre1to1Tuition
+        Curriculum = SchoolDirectTuition
+        StandardRate = CentreDirectTuition
+        Examinations = ExamsSessions
+        SchoolBilledHours = SchoolDirectTuition
+        Venue = PupilResourceHire
+        ResourceBus = PupilResourceHire
+        Staff = PupilResourceHire
+        Organisations = OrganisationResourceHire
+        ChildCare = OrganisationResourceHire
+        StudyCategoryType = Study
+        ' Categories that the activity plan screens test for and that no service type of this
+        ' program is given; each has a number of its own above the ones in use.
+        SchoolClub = 101
+        OtherNonTuition = 102
+        ExternalOrganisation = 103
+        StaffCost = 104
+        Residential = 105
+        Training = 106
+        ' No category set yet.
+        NotSet = 0
+        ' The service type screen's areas, and the further tuition, hire, finance and offering kinds
+        ' that the service type, prospectus, pupil activity and transaction screens test for; no
+        ' service type of this program is given them, each has a number of its own.
+        ApplicationArea = 201
+        EmailArea = 202
+        LoanArea = 203
+        TuitionArea = 204
+        LessonArea = 205
+        InviteArea = 206
+        ImageArea = 207
+        FinanceArea = 208
+        SubjectArea = 209
+        ExamArea = 210
+        OfferArea = 211
+        ProgressionArea = 212
+        EventArea = 213
+        ReportsArea = 214
+        EventTuition = 215
+        TuitionGLH = 216
+        TuitionVideoConference = 217
+        TuitionWeb = 218
+        TuitionCourse = 219
+        TuitionOneOff = 220
+        EquipmentsSpaces = 221
+        PastoralCare = 222
+        ConsultancyAndWorkshops = 223
+        ProgrammeOffering = 224
+        OnlineCourseOffering = 225
+        DraftSchedule = 226
+        SchoolDirectFinanceOnly = 227
+        GroupFinance = 228
+        GiftSupported = 229
+        Review = 230
     End Enum
     Public Enum ServiceTypeCategorySetEnum
         AllServiceTypeCategory = 1

@@ -14,6 +14,14 @@ Public Class StudyMemberModel
     <DataMember()> Public Property Notes As String = ""
     <DataMember()> Public Property AcceptDate As Date? = Nothing
     <DataMember()> Public Property OfferInfo As String = ""
+    ' Load state of the long text fields that the V5 record cards read on demand: _Read once
+    ' loaded, _Reading while a load runs, _Modified once edited. Client-side only.
+    Public Property OfferInfo_Modified As Boolean = False
+    Public Property OfferInfo_Read As Boolean = False
+    Public Property OfferInfo_Reading As Boolean = False
+    Public Property ChangeRequestInfo_Modified As Boolean = False
+    Public Property ChangeRequestInfo_Read As Boolean = False
+    Public Property ChangeRequestInfo_Reading As Boolean = False
     <DataMember()> Public Property PreviousStudyMember As Guid? = Nothing
 
     ''' <summary>

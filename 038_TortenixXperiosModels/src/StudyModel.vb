@@ -18,6 +18,11 @@ Public Class StudyModel
     <DataMember()> Public Property EndDate As DateTime = Date.Now
     <DataMember()> Public Property AcademicYear As Guid = Guid.Empty
     <DataMember()> Public Property Instructions As String = ""
+    ' Load state of the long text fields that the V5 record cards read on demand: _Read once
+    ' loaded, _Reading while a load runs, _Modified once edited. Client-side only.
+    Public Property Instructions_Modified As Boolean = False
+    Public Property Instructions_Read As Boolean = False
+    Public Property Instructions_Reading As Boolean = False
     ''' <summary>
     ''' New studies start as Live ("L"). StudyStatus is a plain String, so it holds StudyStatusEnum
     ''' codes only by convention.

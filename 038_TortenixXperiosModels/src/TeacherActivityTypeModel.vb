@@ -83,6 +83,7 @@ Public Class TeacherActivityTypeModel
         <Description("Purchased Activity")> PurchasedActivity = 5
         <Description("Allowance Activity")> AllowanceActivity = 6
         <Description("Event Activity")> EventActivity = 7
+        GroupMemberActivity = GroupActivity
     End Enum
 
 End Class

@@ -49,6 +49,11 @@ Public Class TortenixFormItemModel
   Public Property ValidRegex As String = ""
   <DataMember()>
   Public Property ValidFormula As String = ""
+  ' Load state of the long text fields that the V5 record cards read on demand: _Read once
+  ' loaded, _Reading while a load runs, _Modified once edited. Client-side only.
+  Public Property ValidFormula_Modified As Boolean = False
+  Public Property ValidFormula_Read As Boolean = False
+  Public Property ValidFormula_Reading As Boolean = False
 
   <DataMember()>
   Public Property MaxChar As Integer = 0

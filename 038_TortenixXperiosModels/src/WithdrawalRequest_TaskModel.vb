@@ -23,6 +23,12 @@ Public Class WithdrawalRequest_TaskModel
         GroupMembership = GroupMember
         Tuition = TuitionApplicant
         Hire_Request = Hire
+        Events = EventDelegate
+        ExamSession = ExamSessionApplicant
+        Group = GroupMember
+        Study = StudyMember
+        Activity = TuitionApplicant
+        Resource = Hire
     End Enum
 #End Region
 

@@ -19,6 +19,15 @@ Public Class XperiosEnums
 		Debtor = 4
 		Group = 5
 		[Event] = 6
+		' The activity plan screens' names: a contact owns a teacher's schedule; the other owners they
+		' test for are given no schedule by this program, each has a number of its own.
+		Contact = Teacher
+		Undefined = 100
+		Room = 101
+		Other = 102
+		Resource = 103
+		TuitionLesson = 104
+		TrainingSession = 105
 	End Enum
 
 	Public Enum TransTypeEnum As Integer
@@ -33,6 +42,13 @@ Public Class XperiosEnums
 		DebtorLedgerRefund = 560
 		DebtorLedgerRefundLine = 565
 		DebtorLedgerJournal = 810
+
+		' The post transaction dialog's names: an adjustment is a ledger journal; a direct invoice
+		' raised from the activity cost is a dialog mode of its own and no stored ledger code.
+		Invoice = DebtorLedgerInvoice
+		Refund = DebtorLedgerRefund
+		Adjustment = DebtorLedgerJournal
+		DirectInvoiceFromActivityCost = 111
 	End Enum
 
 	''' <summary>
@@ -141,5 +157,10 @@ Public Class XperiosEnums
 		Repairer = ContactCategoryRepairer
 		XperiosCustomer = ContactCategoryXperiosCustomer
 		Customer = ContactCategoryXperiosCustomer
+		' The school and prospectus item screens' names: a school is a place that takes tuition, a
+		' venue is a centre.
+		Place = ContactCategorySchool
+		Tuition = ContactCategorySchool
+		Venue = ContactCategoryCentre
 	End Enum
 End Class

@@ -58,6 +58,20 @@ Public Class ApplicationProxy : Inherits TortenixBaseProxy
 
 	End Function
 
+	Public Async Function GetApplicationModelListByInvoiceTransIDAsync(InvoiceTransID As Guid, ApplicationDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ApplicationModel))
+
+		Dim queryString As String = $"InvoiceTransID={InvoiceTransID}&ApplicationDependantsMask={ApplicationDependantsMask}"
+		Return Await Me.GetModelListAsync(Of ApplicationModel)($"Application/GetApplicationModelListByInvoiceTransID", queryString).ConfigureAwait(False)
+
+	End Function
+
+	Public Async Function GetApplicationModelListByInterestSourceAsync(InterestSource As Guid, ApplicationDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ApplicationModel))
+
+		Dim queryString As String = $"InterestSource={InterestSource}&ApplicationDependantsMask={ApplicationDependantsMask}"
+		Return Await Me.GetModelListAsync(Of ApplicationModel)($"Application/GetApplicationModelListByInterestSource", queryString).ConfigureAwait(False)
+
+	End Function
+
 	Public Async Function GetApplicationModelAsync(ApplicationID As Guid, ApplicationDependantsMask As Integer) As Task(Of ServerModelReplyContext(Of ApplicationModel))
 
 		Dim queryString As String = $"ApplicationID={ApplicationID}&ApplicationDependantsMask={ApplicationDependantsMask}"

@@ -78,4 +78,29 @@ Partial Public Class TuitionApplicantProxy
     Return retModel
   End Function
 
+  ''' <summary>
+  ''' The server's fee calculation for a tuition: one model per term with its term, start time and
+  ''' sibling lists. StartDate uses the same UTC millisecond format as FinishOrRemoveSchoolBilledPupil.
+  ''' </summary>
+  Public Async Function FeeCalculationAsync(
+      AcademicYear As Guid,
+      AcademicYearTerm As Guid,
+      StartDate As Date,
+      ActivityRate As Guid,
+      ActivityPlan As Guid,
+      Subsidy As Guid,
+      Remission As Guid,
+      DiscountCodeID As Guid,
+      Debtor As Guid,
+      PupilID As Guid,
+      TuitionApplicant As Guid,
+      VATCode As Guid,
+      ServiceType As Guid) As Task(Of ServerModelListReplyContext(Of TuitionApplicant_FeeCalculationModel))
+
+    Dim QueryString As String = String.Format("AcademicYear={0}&AcademicYearTerm={1}&StartDate={2}&ActivityRate={3}&ActivityPlan={4}&Subsidy={5}&Remission={6}&DiscountCodeID={7}&Debtor={8}&PupilID={9}&TuitionApplicant={10}&VATCode={11}&ServiceType={12}",
+                                    AcademicYear, AcademicYearTerm, StartDate.ToUniversalTime.ToString("yyyy'-'MM'-'dd'T'HH':'mm':'ss'.'fff'Z'"),
+                                    ActivityRate, ActivityPlan, Subsidy, Remission, DiscountCodeID, Debtor, PupilID, TuitionApplicant, VATCode, ServiceType)
+    Return Await GetModelListAsync(Of TuitionApplicant_FeeCalculationModel)("TuitionApplicant/FeeCalculation", QueryString).ConfigureAwait(False)
+  End Function
+
 End Class

@@ -100,6 +100,44 @@ Public Class CollectionDisplayContainerViewModel
         Return SRC
     End Function
 
+    ''' <summary>
+    ''' V5's name for SelectRecordCardAsync. Its callers pass False and get the same reuse of an
+    ''' open card bound to the current lookup row.
+    ''' </summary>
+    Public Function SelectRecordCard(Reload As Boolean) As Task(Of ServerReplyContext)
+        Return SelectRecordCardAsync()
+    End Function
+
+    ''' <summary>
+    ''' V5's synchronous check before the list or menu moves on: each updateable panel asks its
+    ''' own UpdateRequired, and the first refusal returns False.
+    ''' </summary>
+    Public Function UpdateRequired() As Boolean
+        If DisplayPanelCollectionViewModel Is Nothing Then Return True
+        For Each d As DisplayPanelViewModel In DisplayPanelCollectionViewModel.Panels
+            If TypeOf d.ViewModel Is UpdateableViewModel Then
+                If Not CType(d.ViewModel, UpdateableViewModel).UpdateRequired() Then Return False
+            End If
+        Next
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' Starts a session for each panel, keyed by the container's menu item where the panel was
+    ''' added without a key of its own.
+    ''' </summary>
+    Public Sub StartSession()
+        If DisplayPanelCollectionViewModel Is Nothing Then Return
+        For Each p As DisplayPanelViewModel In DisplayPanelCollectionViewModel.Panels
+            If String.IsNullOrEmpty(p.MenuItemKey) AndAlso MenuItem IsNot Nothing Then p.MenuItemKey = MenuItem.ItemKey
+            p.StartSession()
+        Next
+    End Sub
+
+    Public Sub EndSession()
+        If DisplayPanelCollectionViewModel IsNot Nothing Then DisplayPanelCollectionViewModel.EndAllSessions()
+    End Sub
+
     Async Function CloseRecordCardAsync() As Task(Of Boolean)
         ' With no record card there is nothing unsaved, so closing may go ahead.
         If Me.RecordCardViewModel Is Nothing Then Return True

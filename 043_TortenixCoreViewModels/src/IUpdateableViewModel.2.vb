@@ -88,6 +88,8 @@ Public Enum ShapeTypeEnum
     Line
     Rectangle
     Chart
+    ' A report element that draws no shape (text, fields).
+    NotSet
 End Enum
 
 Public Enum SpecialFieldTypeEnum

@@ -175,6 +175,11 @@ Partial Public Class ToolBarItem
         ButtonWithSideText = 3
         SmallButtonWithSideText = 4
         Section = 5
+        ' The V5 view models' spellings.
+        ToolBarButton = Button
+        TaskToolBarButton = Button
+        GroupToolBarButton = Button
+        tbiSeparator = Separator
     End Enum
 
 

@@ -270,7 +270,7 @@ Partial Public MustInherit Class UpdateableViewModel
         End Set
     End Property
 
-    Public Sub RefreshToolBar() Implements IUpdateableViewModel.RefreshToolBar
+    Public Overridable Sub RefreshToolBar() Implements IUpdateableViewModel.RefreshToolBar
         ' Local time of the most recent refresh.
         LastRefresh = Date.Now
 

@@ -149,4 +149,19 @@ Public Class TortenixRichTextDisplay
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Draws the text from charFrom (up to charTo) on the page of e, from the height top down to
+    ''' the page's bottom margin, and gives the index of the first character that did not fit.
+    ''' </summary>
+    Public Function Print(charFrom As Integer, charTo As Integer, e As Drawing.Printing.PrintPageEventArgs, top As Integer) As Integer
+        charTo = Math.Min(charTo, TextLength)
+        If charFrom >= charTo Then Return charTo
+        Dim area As New RectangleF(e.MarginBounds.Left, top, e.MarginBounds.Width, Math.Max(0, e.MarginBounds.Bottom - top))
+        Dim part = Text.Substring(charFrom, charTo - charFrom)
+        Dim chars As Integer, lines As Integer
+        e.Graphics.MeasureString(part, Font, area.Size, StringFormat.GenericTypographic, chars, lines)
+        e.Graphics.DrawString(part.Substring(0, chars), Font, Brushes.Black, area, StringFormat.GenericTypographic)
+        Return charFrom + chars
+    End Function
+
 End Class

@@ -236,12 +236,12 @@ Partial Public Class SchoolProxy
   ''' <param name="Offset">Number of schools to 'offset' the list. Default=0</param>
   ''' <param name="Take">Number of Schools to include in the list, Default=0 (0=All)</param>
   ''' <param name="UseMaster">True = From The Master Database, False=From the 'DeviceID' down-sampled database, Default=False</param>
-  Public Async Function GetSchoolListAsync(IncludeArchive As Boolean, Offset As Integer, Take As Integer, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of Xperios.Models.SchoolModel))
+  Public Async Function GetSchoolListAsync(IncludeArchive As Boolean, Offset As Integer, Take As Integer, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of Models.SchoolModel))
 
     ' Booleans format as True/False, so IncludeArchive False, Offset 20 and Take 10 give
     ' "IncludeArchive=False&Offset=20&Take=10". Take=0 asks for all schools.
     Dim QueryString As String = $"IncludeArchive={IncludeArchive}&Offset={Offset}&Take={Take}"
-    Dim RetValue = Await Me.GetListAsync(Of Xperios.Models.SchoolModel)("School/GetSchoolListAsync", QueryString, UseMaster).ConfigureAwait(False)
+    Dim RetValue = Await Me.GetListAsync(Of Models.SchoolModel)("School/GetSchoolListAsync", QueryString, UseMaster).ConfigureAwait(False)
 
     Return RetValue
 
@@ -257,12 +257,12 @@ Partial Public Class SchoolProxy
   ''' <param name="SchoolDependantsMask">School Dependents, Default=0</param>
   ''' <param name="IncludeContact">True: Include all data on the Contact record, False: just include the Contact record values.</param>
   ''' <param name="UseMaster">True = From The Master Database, False=From the 'DeviceID' down-sampled database, Default=False</param>
-  Public Async Function GetSchoolAsync(SchoolID As Guid, SchoolDependantsMask As Integer, IncludeContact As Boolean, Optional UseMaster As Boolean = False) As Task(Of ServerModelReplyContext(Of Xperios.Models.SchoolModel))
+  Public Async Function GetSchoolAsync(SchoolID As Guid, SchoolDependantsMask As Integer, IncludeContact As Boolean, Optional UseMaster As Boolean = False) As Task(Of ServerModelReplyContext(Of Models.SchoolModel))
 
     ' The Guid uses its default hyphenated format. This single-record call goes to the bare
     ' "School" route through GetAsync, not through a named list action.
     Dim QueryString As String = $"SchoolID={SchoolID}&SchoolDependantsMask={SchoolDependantsMask}&IncludeContact={IncludeContact}"
-    Dim RetValue = Await Me.GetAsync(Of Xperios.Models.SchoolModel)("School", QueryString, UseMaster).ConfigureAwait(False)
+    Dim RetValue = Await Me.GetAsync(Of Models.SchoolModel)("School", QueryString, UseMaster).ConfigureAwait(False)
 
     Return RetValue
 
@@ -277,10 +277,10 @@ Partial Public Class SchoolProxy
   ''' <param name="Area">Area to request.</param>
   ''' <param name="SchoolDependantsMask">Dependant Options</param>
   ''' <param name="UseMaster">True = From The Master Database, False=From the 'DeviceID' down-sampled database, Default=False</param>
-  Public Async Function GetSchoolByAreaAsync(Area As Guid, SchoolDependantsMask As Integer, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of Xperios.Models.SchoolModel))
+  Public Async Function GetSchoolByAreaAsync(Area As Guid, SchoolDependantsMask As Integer, Optional UseMaster As Boolean = False) As Task(Of ServerModelListReplyContext(Of Models.SchoolModel))
 
     Dim QueryString As String = $"Area={Area}&SchoolDependantsMask={SchoolDependantsMask}"
-    Dim RetValue = Await Me.GetListAsync(Of Xperios.Models.SchoolModel)("School/GetSchoolByAreaAsync", QueryString, UseMaster).ConfigureAwait(False)
+    Dim RetValue = Await Me.GetListAsync(Of Models.SchoolModel)("School/GetSchoolByAreaAsync", QueryString, UseMaster).ConfigureAwait(False)
 
     Return RetValue
 

@@ -120,7 +120,7 @@ Partial Public Class ActivityPlanViewModel
 
         Dim ProxyObject As New DataProxy.ActivityPlanProxy()
 
-        Dim ServerReply As ServerModelReplyContext(Of Tortenix.Xperios.Models.ActivityPlanModel) = Await ProxyObject.GetActivityPlanAsync(ID, Me.IncludeDependantsMask, False)
+        Dim ServerReply As ServerModelReplyContext(Of Tortenix.Models.ActivityPlanModel) = Await ProxyObject.GetActivityPlanAsync(ID, Me.IncludeDependantsMask, False)
 
         If ServerReply.Success Then
             ' A successful call with no model is reported as a failure with a not-found error.

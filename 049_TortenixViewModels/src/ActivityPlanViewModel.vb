@@ -43,11 +43,11 @@ Partial Public Class ActivityPlanViewModel : Inherits ListModifyItemBaseViewMode
 	''' <summary>
 	''' Typed view over ItemModelBase. The cast throws if the base holds a model of another type.
 	''' </summary>
-	Public Overloads Property ItemModel() As Tortenix.Xperios.Models.ActivityPlanModel
+	Public Overloads Property ItemModel() As Tortenix.Models.ActivityPlanModel
 		Get
-			Return CType(ItemModelBase, Tortenix.Xperios.Models.ActivityPlanModel)
+			Return CType(ItemModelBase, Tortenix.Models.ActivityPlanModel)
 		End Get
-		Set(value As Tortenix.Xperios.Models.ActivityPlanModel)
+		Set(value As Tortenix.Models.ActivityPlanModel)
 			ItemModelBase = value
 		End Set
 	End Property

@@ -8,7 +8,7 @@ Imports Tortenix.Core.ViewModels
 Imports Tortenix.Core
 
 Partial Public Class ActivityRateViewModel
-    Inherits RecordCardBaseViewModel(Of Tortenix.Xperios.Models.ActivityRateModel) 
+    Inherits RecordCardBaseViewModel(Of Tortenix.Models.ActivityRateModel) 
 
 #Region "Properties ============================================================================="
 

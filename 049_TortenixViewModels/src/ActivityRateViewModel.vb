@@ -7,7 +7,7 @@ Imports Zendevio.Models
 Imports Tortenix.Core.ViewModels
 
 Partial Public Class ActivityRateViewModel
-    Inherits RecordCardBaseViewModel(Of Tortenix.Xperios.Models.ActivityRateModel)
+    Inherits RecordCardBaseViewModel(Of Tortenix.Models.ActivityRateModel)
 
     ''' <summary>
     ''' Charge rows belonging to this rate; created in DefineDependantViewModels, which must run

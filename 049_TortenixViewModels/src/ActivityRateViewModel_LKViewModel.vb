@@ -18,7 +18,7 @@ Partial Public Class ActivityRateViewModel
 		Get
 			Return New ActivityRateViewModel() With
 			{
-				.ItemModel = New Tortenix.Xperios.Models.ActivityRateModel(),
+				.ItemModel = New Tortenix.Models.ActivityRateModel(),
 				.LKViewModel = New LKActivityRateViewModel() With
 				{
 					.LKActivityRateModel = New Tortenix.Models.LKActivityRateModel()
@@ -62,7 +62,7 @@ Partial Public Class ActivityRateViewModel
             LookupsLoaded = Await LoadLookups()
             BeforeGetItem() 
             Dim ActivityRateProxy As New Tortenix.DataProxy.ActivityRateProxy()
-            Dim ServerReplyContext As Tortenix.Xperios.Core.ServerModelReplyContext (Of Tortenix.Xperios.Models.ActivityRateModel) = Await ActivityRateProxy.GetActivityRateAsync(ID, IncludeDependantsMask, False)
+            Dim ServerReplyContext As Tortenix.Xperios.Core.ServerModelReplyContext (Of Tortenix.Models.ActivityRateModel) = Await ActivityRateProxy.GetActivityRateAsync(ID, IncludeDependantsMask, False)
             If ServerReplyContext.Success Then
                 ' A successful reply with no model is turned into a failed reply with a not-found
                 ' error.

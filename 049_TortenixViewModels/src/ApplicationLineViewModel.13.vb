@@ -76,7 +76,7 @@ Partial Public Class ApplicationLineViewModel
   End Property
   ''' <summary>
   ''' A non-Nothing result from GetAvailableLK is used as is, even when empty, and the
-  ''' DisplayExpression filter is then skipped. The filter applies only to the fallback list.
+  ''' archive filter is then skipped. The filter applies only to the fallback list.
   ''' Without either list the result is Nothing. Each read builds a new List, so callers should
   ''' not rely on getting the same instance back.
   ''' </summary>
@@ -87,7 +87,7 @@ Partial Public Class ApplicationLineViewModel
         Return AvailableList.ToList
       Else
         If VATCodeLK IsNot Nothing
-          Return VATCodeLK.Where(Function(v) v.DisplayExpression = True).ToList
+          Return VATCodeLK.Where(Function(v) v.Archive = False).ToList
         Else
           Return Nothing
         End If
@@ -115,7 +115,7 @@ Partial Public Class ApplicationLineViewModel
   End Property
   ''' <summary>
   ''' Same rules as AvailableVATCodeLK: a GetAvailableLK result, even an empty one, takes priority
-  ''' over the DisplayExpression-filtered list.
+  ''' over the list without archived entries.
   ''' </summary>
   Public ReadOnly Property AvailableTortenixFormLK As List(Of LKTortenixFormViewModel)
     Get
@@ -124,7 +124,7 @@ Partial Public Class ApplicationLineViewModel
         Return AvailableList.ToList
       Else
         If TortenixFormLK IsNot Nothing
-          Return TortenixFormLK.Where(Function(v) v.DisplayExpression = True).ToList
+          Return TortenixFormLK.Where(Function(v) v.Archive = False).ToList
         Else
           Return Nothing
         End If
@@ -156,7 +156,7 @@ Partial Public Class ApplicationLineViewModel
         Return AvailableList.ToList
       Else
         If ServiceTypeLK IsNot Nothing
-          Return ServiceTypeLK.Where(Function(v) v.DisplayExpression = True).ToList
+          Return ServiceTypeLK.Where(Function(v) v.Archive = False).ToList
         Else
           Return Nothing
         End If
@@ -188,7 +188,7 @@ Partial Public Class ApplicationLineViewModel
         Return AvailableList.ToList
       Else
         If BursaryLK IsNot Nothing
-          Return BursaryLK.Where(Function(v) v.DisplayExpression = True).ToList
+          Return BursaryLK.Where(Function(v) v.Archive = False).ToList
         Else
           Return Nothing
         End If
@@ -220,7 +220,7 @@ Partial Public Class ApplicationLineViewModel
         Return AvailableList.ToList
       Else
         If ExamBoardCentreLK IsNot Nothing
-          Return ExamBoardCentreLK.Where(Function(v) v.DisplayExpression = True).ToList
+          Return ExamBoardCentreLK.Where(Function(v) v.Archive = False).ToList
         Else
           Return Nothing
         End If
@@ -252,7 +252,7 @@ Partial Public Class ApplicationLineViewModel
         Return AvailableList.ToList
       Else
         If ExamBoardGradeLK IsNot Nothing
-          Return ExamBoardGradeLK.Where(Function(v) v.DisplayExpression = True).ToList
+          Return ExamBoardGradeLK.Where(Function(v) v.Archive = False).ToList
         Else
           Return Nothing
         End If
@@ -284,7 +284,7 @@ Partial Public Class ApplicationLineViewModel
         Return AvailableList.ToList
       Else
         If SubjectLK IsNot Nothing
-          Return SubjectLK.Where(Function(v) v.DisplayExpression = True).ToList
+          Return SubjectLK.Where(Function(v) v.Archive = False).ToList
         Else
           Return Nothing
         End If

@@ -606,7 +606,7 @@ Partial Public Class ApplicationViewModel
             If Not result Is Nothing Then
                 Return result.ToList()
             ElseIf Not Me.InterestSourceLK Is Nothing Then
-                Return Me.InterestSourceLK.Where(Function(rx) rx.Available).ToList()
+                Return Me.InterestSourceLK.Where(Function(rx) Not rx.Archive).ToList()
             Else
                 Return Nothing
             End If
@@ -639,7 +639,7 @@ Partial Public Class ApplicationViewModel
             If Not result Is Nothing Then
                 Return result.ToList()
             ElseIf Not Me.VATCodeLK Is Nothing Then
-                Return Me.VATCodeLK.Where(Function(rx) rx.Available).ToList()
+                Return Me.VATCodeLK.Where(Function(rx) Not rx.Archive).ToList()
             Else
                 Return Nothing
             End If
@@ -672,7 +672,7 @@ Partial Public Class ApplicationViewModel
             If Not result Is Nothing Then
                 Return result.ToList()
             ElseIf Not Me.TortenixFormLK Is Nothing Then
-                Return Me.TortenixFormLK.Where(Function(rx) rx.Available).ToList()
+                Return Me.TortenixFormLK.Where(Function(rx) Not rx.Archive).ToList()
             Else
                 Return Nothing
             End If
@@ -705,7 +705,7 @@ Partial Public Class ApplicationViewModel
             If Not result Is Nothing Then
                 Return result.ToList()
             ElseIf Not Me.ServiceTypeLK Is Nothing Then
-                Return Me.ServiceTypeLK.Where(Function(rx) rx.Available).ToList()
+                Return Me.ServiceTypeLK.Where(Function(rx) Not rx.Archive).ToList()
             Else
                 Return Nothing
             End If
@@ -738,7 +738,7 @@ Partial Public Class ApplicationViewModel
             If Not result Is Nothing Then
                 Return result.ToList()
             ElseIf Not Me.BursaryLK Is Nothing Then
-                Return Me.BursaryLK.Where(Function(rx) rx.Available).ToList()
+                Return Me.BursaryLK.Where(Function(rx) Not rx.Archive).ToList()
             Else
                 Return Nothing
             End If
@@ -771,7 +771,7 @@ Partial Public Class ApplicationViewModel
             If Not result Is Nothing Then
                 Return result.ToList()
             ElseIf Not Me.ExamBoardCentreLK Is Nothing Then
-                Return Me.ExamBoardCentreLK.Where(Function(rx) rx.Available).ToList()
+                Return Me.ExamBoardCentreLK.Where(Function(rx) Not rx.Archive).ToList()
             Else
                 Return Nothing
             End If
@@ -804,7 +804,7 @@ Partial Public Class ApplicationViewModel
             If Not result Is Nothing Then
                 Return result.ToList()
             ElseIf Not Me.ExamBoardGradeLK Is Nothing Then
-                Return Me.ExamBoardGradeLK.Where(Function(rx) rx.Available).ToList()
+                Return Me.ExamBoardGradeLK.Where(Function(rx) Not rx.Archive).ToList()
             Else
                 Return Nothing
             End If

@@ -14,10 +14,8 @@ Partial Public Class ApplicationViewModel
                 Return lk.ToList
             End If
             If SubjectLK IsNot Nothing Then
-                ' A subject qualifies if it allows general lookup use or use during an
-                ' application. Or does not short-circuit, so both CanOperate checks run for every
-                ' item.
-                Return SubjectLK.Where(Function(i) i.CanOperate(TortenixCoreEnums.OperationTypeEnum.LKUse) Or i.CanOperate(TortenixCoreEnums.OperationTypeEnum.SysLKWhenApplication)).ToList
+                ' A subject qualifies unless it is archived.
+                Return SubjectLK.Where(Function(i) Not i.Archive).ToList
             End If
             ' With neither source present the result is Nothing, not an empty list, so callers
             ' must test for Nothing.

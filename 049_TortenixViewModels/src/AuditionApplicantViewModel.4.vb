@@ -19,7 +19,7 @@ Partial Public Class AuditionApplicantViewModel
             If lk IsNot Nothing Then
                 Return lk.ToList
             Else
-                If AuditionLK IsNot Nothing Then Return (From l In AuditionLK Where l.Active = True).ToList Else Return Nothing
+                If AuditionLK IsNot Nothing Then Return (From l In AuditionLK Where l.Archive = False).ToList Else Return Nothing
             End If
         End Get
     End Property
@@ -45,7 +45,7 @@ Partial Public Class AuditionApplicantViewModel
             If lk IsNot Nothing Then
                 Return lk.ToList
             Else
-                If DiscountCodeLK IsNot Nothing Then Return (From l In DiscountCodeLK Where l.Active = True).ToList Else Return Nothing
+                If DiscountCodeLK IsNot Nothing Then Return (From l In DiscountCodeLK Where l.Archive = False).ToList Else Return Nothing
             End If
         End Get
     End Property
@@ -69,7 +69,7 @@ Partial Public Class AuditionApplicantViewModel
             If lk IsNot Nothing Then
                 Return lk.ToList
             Else
-                If BursaryLK IsNot Nothing Then Return (From l In BursaryLK Where l.Active = True).ToList Else Return Nothing
+                If BursaryLK IsNot Nothing Then Return (From l In BursaryLK Where l.Archive = False).ToList Else Return Nothing
             End If
         End Get
     End Property
@@ -93,7 +93,7 @@ Partial Public Class AuditionApplicantViewModel
             If lk IsNot Nothing Then
                 Return lk.ToList
             Else
-                If VATCodeLK IsNot Nothing Then Return (From l In VATCodeLK Where l.Active = True).ToList Else Return Nothing
+                If VATCodeLK IsNot Nothing Then Return (From l In VATCodeLK Where l.Archive = False).ToList Else Return Nothing
             End If
         End Get
     End Property
@@ -117,7 +117,7 @@ Partial Public Class AuditionApplicantViewModel
             If lk IsNot Nothing Then
                 Return lk.ToList
             Else
-                If InterestSourceLK IsNot Nothing Then Return (From l In InterestSourceLK Where l.Active = True).ToList Else Return Nothing
+                If InterestSourceLK IsNot Nothing Then Return (From l In InterestSourceLK Where l.Archive = False).ToList Else Return Nothing
             End If
         End Get
     End Property
@@ -141,7 +141,7 @@ Partial Public Class AuditionApplicantViewModel
             If lk IsNot Nothing Then
                 Return lk.ToList
             Else
-                If TortenixFormLK IsNot Nothing Then Return (From l In TortenixFormLK Where l.Active = True).ToList Else Return Nothing
+                If TortenixFormLK IsNot Nothing Then Return (From l In TortenixFormLK Where l.Archive = False).ToList Else Return Nothing
             End If
         End Get
     End Property
@@ -165,7 +165,7 @@ Partial Public Class AuditionApplicantViewModel
             If lk IsNot Nothing Then
                 Return lk.ToList
             Else
-                If LeaveReasonLK IsNot Nothing Then Return (From l In LeaveReasonLK Where l.Active = True).ToList Else Return Nothing
+                If LeaveReasonLK IsNot Nothing Then Return (From l In LeaveReasonLK Where l.Archive = False).ToList Else Return Nothing
             End If
         End Get
     End Property
@@ -189,7 +189,7 @@ Partial Public Class AuditionApplicantViewModel
             If lk IsNot Nothing Then
                 Return lk.ToList
             Else
-                If GenreLK IsNot Nothing Then Return (From l In GenreLK Where l.Active = True).ToList Else Return Nothing
+                If GenreLK IsNot Nothing Then Return (From l In GenreLK Where l.Archive = False).ToList Else Return Nothing
             End If
         End Get
     End Property
@@ -213,7 +213,7 @@ Partial Public Class AuditionApplicantViewModel
             If lk IsNot Nothing Then
                 Return lk.ToList
             Else
-                If SubjectLK IsNot Nothing Then Return (From l In SubjectLK Where l.Active = True).ToList Else Return Nothing
+                If SubjectLK IsNot Nothing Then Return (From l In SubjectLK Where l.Archive = False).ToList Else Return Nothing
             End If
         End Get
     End Property
@@ -237,7 +237,7 @@ Partial Public Class AuditionApplicantViewModel
             If lk IsNot Nothing Then
                 Return lk.ToList
             Else
-                If ExamBoardLK IsNot Nothing Then Return (From l In ExamBoardLK Where l.Active = True).ToList Else Return Nothing
+                If ExamBoardLK IsNot Nothing Then Return (From l In ExamBoardLK Where l.Archive = False).ToList Else Return Nothing
             End If
         End Get
     End Property
@@ -261,7 +261,7 @@ Partial Public Class AuditionApplicantViewModel
             If lk IsNot Nothing Then
                 Return lk.ToList
             Else
-                If ExamBoardGradeLK IsNot Nothing Then Return (From l In ExamBoardGradeLK Where l.Active = True).ToList Else Return Nothing
+                If ExamBoardGradeLK IsNot Nothing Then Return (From l In ExamBoardGradeLK Where l.Archive = False).ToList Else Return Nothing
             End If
         End Get
     End Property
@@ -285,7 +285,7 @@ Partial Public Class AuditionApplicantViewModel
             If lk IsNot Nothing Then
                 Return lk.ToList
             Else
-                If LearningDurationLK IsNot Nothing Then Return (From l In LearningDurationLK Where l.Active = True).ToList Else Return Nothing
+                If LearningDurationLK IsNot Nothing Then Return (From l In LearningDurationLK Where l.Archive = False).ToList Else Return Nothing
             End If
         End Get
     End Property
@@ -311,7 +311,7 @@ Partial Public Class AuditionApplicantViewModel
             ' collection supplies the filtered list when attached.
             If ParentCollection IsNot Nothing Then Return ParentCollection.AvailableContactTagLK
             ' When unattached, this filters ContactTagLK to Active entries.
-            Return (From d In ContactTagLK Where d.Active = True).ToList
+            Return (From d In ContactTagLK Where d.Archive = False).ToList
         End Get
     End Property
 

@@ -156,14 +156,11 @@ Partial Public Class AuditionApplicantViewModelCollection
             If Me.IsDependancyViewModel Then
                 Return Me.ParentViewModel.GetValue(Of List(Of LKAuditionViewModel))("AvailableAuditionLK")
             Else
-                ' An entry stays in the list if it qualifies or if its key equals this
-                ' collection's ID, and only if it is not hidden from audition applications.
-                ' For example, an entry with QualifiedForAuditionApplications False whose
-                ' Audition equals ID is kept. An entry with HiddenFromAuditionApplication True
-                ' is dropped even when its key matches. AuditionLK must be set first: calling
+                ' An entry stays in the list unless it is archived (the lookup rows carry no
+                ' other availability flag). AuditionLK must be set first: calling
                 ' Where on Nothing throws ArgumentNullException. ToList builds a new list on
                 ' every read, so changes to the result do not reach AuditionLK.
-                Return Me.AuditionLK.Where(Function(Item) (Item.QualifiedForAuditionApplications = True OrElse Item.Audition = ID) AndAlso Item.HiddenFromAuditionApplication = False).ToList
+                Return Me.AuditionLK.Where(Function(Item) Not Item.Archive).ToList
             End If
         End Get
     End Property
@@ -184,7 +181,7 @@ Partial Public Class AuditionApplicantViewModelCollection
             If Me.IsDependancyViewModel Then
                 Return Me.ParentViewModel.GetValue(Of List(Of LKDiscountCodeViewModel))("AvailableDiscountCodeLK")
             Else
-                Return Me.DiscountCodeLK.Where(Function(Item) (Item.AppliesToClassFees = True OrElse Item.DiscountCode = ID) AndAlso Item.HiddenFromAuditionApplication = False).ToList
+                Return Me.DiscountCodeLK.Where(Function(Item) Not Item.Archive).ToList
             End If
         End Get
     End Property
@@ -205,7 +202,7 @@ Partial Public Class AuditionApplicantViewModelCollection
             If Me.IsDependancyViewModel Then
                 Return Me.ParentViewModel.GetValue(Of List(Of LKBursaryViewModel))("AvailableBursaryLK")
             Else
-                Return Me.BursaryLK.Where(Function(Item) (Item.Applied = True OrElse Item.Bursary = ID) AndAlso Item.HiddenFromAuditionApplication = False).ToList
+                Return Me.BursaryLK.Where(Function(Item) Not Item.Archive).ToList
             End If
         End Get
     End Property
@@ -226,7 +223,7 @@ Partial Public Class AuditionApplicantViewModelCollection
             If Me.IsDependancyViewModel Then
                 Return Me.ParentViewModel.GetValue(Of List(Of LKVATCodeViewModel))("AvailableVATCodeLK")
             Else
-                Return Me.VATCodeLK.Where(Function(Item) (Item.Applied = True OrElse Item.VATCode = ID) AndAlso Item.HiddenFromAuditionApplication = False).ToList
+                Return Me.VATCodeLK.Where(Function(Item) Not Item.Archive).ToList
             End If
         End Get
     End Property
@@ -247,7 +244,7 @@ Partial Public Class AuditionApplicantViewModelCollection
             If Me.IsDependancyViewModel Then
                 Return Me.ParentViewModel.GetValue(Of List(Of LKInterestSourceViewModel))("AvailableInterestSourceLK")
             Else
-                Return Me.InterestSourceLK.Where(Function(Item) (Item.Active = True OrElse Item.InterestSource = ID) AndAlso Item.HiddenFromAuditionApplication = False).ToList
+                Return Me.InterestSourceLK.Where(Function(Item) Not Item.Archive).ToList
             End If
         End Get
     End Property
@@ -268,7 +265,7 @@ Partial Public Class AuditionApplicantViewModelCollection
             If Me.IsDependancyViewModel Then
                 Return Me.ParentViewModel.GetValue(Of List(Of LKTortenixFormViewModel))("AvailableTortenixFormLK")
             Else
-                Return Me.TortenixFormLK.Where(Function(Item) (Item.Group = True OrElse Item.TortenixForm = ID) AndAlso Item.HiddenFromAuditionApplication = False).ToList
+                Return Me.TortenixFormLK.Where(Function(Item) Not Item.Archive).ToList
             End If
         End Get
     End Property
@@ -289,9 +286,8 @@ Partial Public Class AuditionApplicantViewModelCollection
             If Me.IsDependancyViewModel Then
                 Return Me.ParentViewModel.GetValue(Of List(Of LKLeaveReasonViewModel))("AvailableLeaveReasonLK")
             Else
-                ' Leave reasons have no qualifying flag or current-key exception. Only the
-                ' hidden flag filters them.
-                Return Me.LeaveReasonLK.Where(Function(Item) (Item.HiddenFromAuditionApplication = False)).ToList
+                ' Only archived leave reasons are left out.
+                Return Me.LeaveReasonLK.Where(Function(Item) Not Item.Archive).ToList
             End If
         End Get
     End Property
@@ -312,7 +308,7 @@ Partial Public Class AuditionApplicantViewModelCollection
             If Me.IsDependancyViewModel Then
                 Return Me.ParentViewModel.GetValue(Of List(Of LKGenreViewModel))("AvailableGenreLK")
             Else
-                Return Me.GenreLK.Where(Function(Item) (Item.QualifiedForAuditionApplications = True OrElse Item.Genre = ID) AndAlso Item.HiddenFromAuditionApplication = False).ToList
+                Return Me.GenreLK.Where(Function(Item) Not Item.Archive).ToList
             End If
         End Get
     End Property
@@ -335,7 +331,7 @@ Partial Public Class AuditionApplicantViewModelCollection
             Else
                 ' Or evaluates both operands, unlike OrElse, but for these Boolean comparisons
                 ' the result is the same.
-                Return Me.SubjectLK.Where(Function(Item) (Item.Subject = ID Or Item.Active = True) AndAlso Item.HiddenFromAuditionApplication = False).ToList
+                Return Me.SubjectLK.Where(Function(Item) Not Item.Archive).ToList
             End If
         End Get
     End Property
@@ -356,7 +352,7 @@ Partial Public Class AuditionApplicantViewModelCollection
             If Me.IsDependancyViewModel Then
                 Return Me.ParentViewModel.GetValue(Of List(Of LKExamBoardViewModel))("AvailableExamBoardLK")
             Else
-                Return Me.ExamBoardLK.Where(Function(Item) (Item.ExamBoard = ID Or Item.Active = True) AndAlso Item.HiddenFromAuditionApplication = False).ToList
+                Return Me.ExamBoardLK.Where(Function(Item) Not Item.Archive).ToList
             End If
         End Get
     End Property
@@ -377,7 +373,7 @@ Partial Public Class AuditionApplicantViewModelCollection
             If Me.IsDependancyViewModel Then
                 Return Me.ParentViewModel.GetValue(Of List(Of LKExamBoardGradeViewModel))("AvailableExamBoardGradeLK")
             Else
-                Return Me.ExamBoardGradeLK.Where(Function(Item) (Item.ExamBoardGrade = ID OrElse Item.Active = True) AndAlso Item.HiddenFromAuditionApplication = False).ToList
+                Return Me.ExamBoardGradeLK.Where(Function(Item) Not Item.Archive).ToList
             End If
         End Get
     End Property
@@ -398,7 +394,7 @@ Partial Public Class AuditionApplicantViewModelCollection
             If Me.IsDependancyViewModel Then
                 Return Me.ParentViewModel.GetValue(Of List(Of LKLearningDurationViewModel))("AvailableLearningDurationLK")
             Else
-                Return Me.LearningDurationLK.Where(Function(Item) (Item.LearningDuration = ID Or Item.Active = True) AndAlso Item.HiddenFromAuditionApplication = False).ToList
+                Return Me.LearningDurationLK.Where(Function(Item) Not Item.Archive).ToList
             End If
         End Get
     End Property

@@ -2388,7 +2388,7 @@ Public Class ConsoleViewModel
 
             ' Activator.CreateInstance needs a public parameterless constructor and throws instead
             ' of returning Nothing. Such failures end up in the Catch below.
-            Dim LookupViewModel As ILKBaseViewModelCollection = Activator.CreateInstance(LKViewModelType)
+            Dim LookupViewModel As LKBaseViewModelCollection = Activator.CreateInstance(LKViewModelType)
             If LookupViewModel Is Nothing Then
                 DisplayErrorMessage("Load Lookup View Model", "Lookup View Model for " & SelectedMenuItem.ItemKey & " not implemented yet or cannot be displayed due to the error")
                 Exit Sub
@@ -2459,7 +2459,7 @@ Public Class ConsoleViewModel
                 Exit Sub
             End If
 
-            Dim LookupViewModel As ILKBaseViewModelCollection = Activator.CreateInstance(LKViewModelType)
+            Dim LookupViewModel As LKBaseViewModelCollection = Activator.CreateInstance(LKViewModelType)
             If LookupViewModel Is Nothing Then
                 DisplayErrorMessage("Load Lookup View Model", "Lookup View Model for " & SelectedMenuItem.ItemKey & " not implemented yet or cannot be displayed due to the error")
                 Exit Sub

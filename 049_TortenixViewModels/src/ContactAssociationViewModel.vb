@@ -746,7 +746,7 @@ Partial Public Class ContactAssociationViewModel
             Dim oAvailableLK As IEnumerable(Of LKJobRoleViewModel) = MyBase.GetAvailableLK(Of LKJobRoleViewModel)()
             If oAvailableLK IsNot Nothing Then Return oAvailableLK.ToList
             If JobRoleLK IsNot Nothing Then
-                Return JobRoleLK.Where(Function(i) i.Available).ToList
+                Return JobRoleLK.Where(Function(i) Not i.Archive).ToList
             End If
             Return Nothing
         End Get
@@ -776,7 +776,7 @@ Partial Public Class ContactAssociationViewModel
             Dim oAvailableLK As IEnumerable(Of LKPersonaViewModel) = MyBase.GetAvailableLK(Of LKPersonaViewModel)()
             If oAvailableLK IsNot Nothing Then Return oAvailableLK.ToList
             If PersonaLK IsNot Nothing Then
-                Return PersonaLK.Where(Function(i) i.Available).ToList
+                Return PersonaLK.Where(Function(i) Not i.Archive).ToList
             End If
             Return Nothing
         End Get

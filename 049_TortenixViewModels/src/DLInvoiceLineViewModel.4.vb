@@ -173,8 +173,8 @@ Partial Public Class DLInvoiceLineViewModel
             Else
                 If BursaryLK IsNot Nothing Then
                     ' The fallback lists of bursaries, remissions, discount codes, ledger codes
-                    ' and users keep only entries with IsActive True.
-                    Return BursaryLK.Where(Function(c) c.IsActive = True).ToList
+                    ' and users leave out archived entries.
+                    Return BursaryLK.Where(Function(c) c.Archive = False).ToList
                 Else
                     Return Nothing
                 End If
@@ -209,7 +209,7 @@ Partial Public Class DLInvoiceLineViewModel
                 Return aLK.ToList()
             Else
                 If RemissionLK IsNot Nothing Then
-                    Return RemissionLK.Where(Function(c) c.IsActive = True).ToList
+                    Return RemissionLK.Where(Function(c) c.Archive = False).ToList
                 Else
                     Return Nothing
                 End If
@@ -244,7 +244,7 @@ Partial Public Class DLInvoiceLineViewModel
                 Return aLK.ToList()
             Else
                 If DiscountCodeLK IsNot Nothing Then
-                    Return DiscountCodeLK.Where(Function(c) c.IsActive = True).ToList
+                    Return DiscountCodeLK.Where(Function(c) c.Archive = False).ToList
                 Else
                     Return Nothing
                 End If
@@ -279,7 +279,7 @@ Partial Public Class DLInvoiceLineViewModel
                 Return aLK.ToList()
             Else
                 If LedgerCodeLK IsNot Nothing Then
-                    Return LedgerCodeLK.Where(Function(c) c.IsActive = True).ToList
+                    Return LedgerCodeLK.Where(Function(c) c.Archive = False).ToList
                 Else
                     Return Nothing
                 End If
@@ -314,7 +314,7 @@ Partial Public Class DLInvoiceLineViewModel
                 Return aLK.ToList()
             Else
                 If UserLK IsNot Nothing Then
-                    Return UserLK.Where(Function(c) c.IsActive = True).ToList
+                    Return UserLK.Where(Function(c) c.Archive = False).ToList
                 Else
                     Return Nothing
                 End If

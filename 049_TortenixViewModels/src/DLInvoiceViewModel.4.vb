@@ -664,7 +664,7 @@ Partial Public Class DLInvoiceViewModel
     Public Shared ReadOnly Property DLInvoiceViewModel_DesignMode As DLInvoiceViewModel
         Get
             Dim rVal As New DLInvoiceViewModel(New DLInvoiceViewModelCollection(), True, Nothing, Nothing)
-            Dim mModel As New Tortenix.Xperios.Models.DLInvoiceModel
+            Dim mModel As New Tortenix.Models.DLInvoiceModel
             rVal.ItemModelBase = mModel
             Return rVal
         End Get

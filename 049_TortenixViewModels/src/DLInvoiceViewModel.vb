@@ -50,11 +50,11 @@ Partial Public Class DLInvoiceViewModel
     ''' This is a typed view of ItemModelBase. DirectCast passes Nothing through unchanged and
     ''' throws InvalidCastException if the base holds a different model type.
     ''' </summary>
-    Public Property ItemModel As Tortenix.Xperios.Models.DLInvoiceModel
+    Public Property ItemModel As Tortenix.Models.DLInvoiceModel
         Get
-            Return DirectCast(ItemModelBase, Tortenix.Xperios.Models.DLInvoiceModel)
+            Return DirectCast(ItemModelBase, Tortenix.Models.DLInvoiceModel)
         End Get
-        Set(value As Tortenix.Xperios.Models.DLInvoiceModel)
+        Set(value As Tortenix.Models.DLInvoiceModel)
             ItemModelBase = value
         End Set
     End Property

@@ -350,7 +350,7 @@ Partial Public Class DLRefundViewModel
                 Return LKTable.ToList
             Else
                 If UserLK IsNot Nothing Then
-                    Return UserLK.Where(Function(m As LKUserViewModel) m.Available).ToList
+                    Return UserLK.Where(Function(m As LKUserViewModel) Not m.Archive).ToList
                 Else
                     Return Nothing
                 End If

@@ -39,7 +39,7 @@ Partial Public Class DLRefundViewModel
     ''' <summary>
     ''' The associated item model from the Data Layer
     ''' </summary>
-    Public Shadows Property ItemModel As Tortenix.Xperios.Models.DLRefundModel
+    Public Shadows Property ItemModel As Tortenix.Models.DLRefundModel
         Get
             ' The base stores the model untyped, and this getter narrows it to DLRefundModel.
             ' The base must therefore hold only a DLRefundModel or Nothing. Because this
@@ -47,7 +47,7 @@ Partial Public Class DLRefundViewModel
             ' member, not this typed one.
             Return MyBase.ItemModelBase
         End Get
-        Set(value As Tortenix.Xperios.Models.DLRefundModel)
+        Set(value As Tortenix.Models.DLRefundModel)
             MyBase.ItemModelBase = value
         End Set
     End Property

@@ -113,7 +113,7 @@ Partial Public Class EventDelegateViewModelCollection
         Get
             ' When standalone, EventLK must be set first, or the Where call fails on Nothing.
             Return If(IsDependancyViewModel, ParentViewModel.GetValue(Of List(Of LKEventViewModel))("AvailableEventLK"), 
-                EventLK.Where(Function(a) a.IsAvailable).ToList)
+                EventLK.Where(Function(a) Not a.Archive).ToList)
         End Get
     End Property
 
@@ -130,7 +130,7 @@ Partial Public Class EventDelegateViewModelCollection
     ReadOnly Property AvailableLeaveReasonLK As List(Of LKLeaveReasonViewModel)
         Get
             Return If(IsDependancyViewModel, ParentViewModel.GetValue(Of List(Of LKLeaveReasonViewModel))("AvailableLeaveReasonLK"), 
-                LeaveReasonLK.Where(Function(a) a.IsAvailable).ToList)
+                LeaveReasonLK.Where(Function(a) Not a.Archive).ToList)
         End Get
     End Property
 
@@ -147,7 +147,7 @@ Partial Public Class EventDelegateViewModelCollection
     ReadOnly Property AvailableDiscountCodeLK As List(Of LKDiscountCodeViewModel)
         Get
             Return If(IsDependancyViewModel, ParentViewModel.GetValue(Of List(Of LKDiscountCodeViewModel))("AvailableDiscountCodeLK"), 
-                DiscountCodeLK.Where(Function(a) a.IsAvailable).ToList)
+                DiscountCodeLK.Where(Function(a) Not a.Archive).ToList)
         End Get
     End Property
 
@@ -164,7 +164,7 @@ Partial Public Class EventDelegateViewModelCollection
     ReadOnly Property AvailableBursaryLK As List(Of LKBursaryViewModel)
         Get
             Return If(IsDependancyViewModel, ParentViewModel.GetValue(Of List(Of LKBursaryViewModel))("AvailableBursaryLK"), 
-                BursaryLK.Where(Function(a) a.IsAvailable).ToList)
+                BursaryLK.Where(Function(a) Not a.Archive).ToList)
         End Get
     End Property
 
@@ -181,7 +181,7 @@ Partial Public Class EventDelegateViewModelCollection
     ReadOnly Property AvailableVATCodeLK As List(Of LKVATCodeViewModel)
         Get
             Return If(IsDependancyViewModel, ParentViewModel.GetValue(Of List(Of LKVATCodeViewModel))("AvailableVATCodeLK"), 
-                VATCodeLK.Where(Function(a) a.IsAvailable).ToList)
+                VATCodeLK.Where(Function(a) Not a.Archive).ToList)
         End Get
     End Property
 
@@ -198,7 +198,7 @@ Partial Public Class EventDelegateViewModelCollection
     ReadOnly Property AvailableInterestSourceLK As List(Of LKInterestSourceViewModel)
         Get
             Return If(IsDependancyViewModel, ParentViewModel.GetValue(Of List(Of LKInterestSourceViewModel))("AvailableInterestSourceLK"), 
-                InterestSourceLK.Where(Function(a) a.IsAvailable).ToList)
+                InterestSourceLK.Where(Function(a) Not a.Archive).ToList)
         End Get
     End Property
 
@@ -215,7 +215,7 @@ Partial Public Class EventDelegateViewModelCollection
     ReadOnly Property AvailableTortenixFormLK As List(Of LKTortenixFormViewModel)
         Get
             Return If(IsDependancyViewModel, ParentViewModel.GetValue(Of List(Of LKTortenixFormViewModel))("AvailableTortenixFormLK"), 
-                TortenixFormLK.Where(Function(a) a.IsAvailable).ToList)
+                TortenixFormLK.Where(Function(a) Not a.Archive).ToList)
         End Get
     End Property
 
@@ -240,7 +240,7 @@ Partial Public Class EventDelegateViewModelCollection
             ' Unlike the other Available lists, this never defers to the parent and gives Nothing
             ' instead of failing when there are no tags.
             Return If(ContactTagLK Is Nothing, Nothing,
-                ContactTagLK.Where(Function(a) a.IsAvailable).ToList)
+                ContactTagLK.Where(Function(a) Not a.Archive).ToList)
         End Get
     End Property
 

@@ -6,7 +6,7 @@ Imports Zendevio.ViewModels
 Imports Ensemble = Tortenix.Models
 
 Partial Public Class EventViewModel
-  Inherits RecordCardBaseViewModel(Of Ensemble.EventModel)
+  Inherits RecordCardBaseViewModel(Of EventModel)
 
 #Region " VATCode_VATCodeLK "
 

@@ -20,7 +20,7 @@ Partial Public Class ExamSessionApplicantViewModel
       If returnValue IsNot Nothing Then Return returnValue.ToList
 
       If DiscountCodeLK IsNot Nothing Then
-        Return DiscountCodeLK.Where(Function(l) l.Available).ToList
+        Return DiscountCodeLK.Where(Function(l) Not l.Archive).ToList
       End If
 
       ' Nothing, not an empty list, is returned when neither source supplies a list. Callers must
@@ -63,7 +63,7 @@ Partial Public Class ExamSessionApplicantViewModel
       If returnValue IsNot Nothing Then Return returnValue.ToList
 
       If BursaryLK IsNot Nothing Then
-        Return BursaryLK.Where(Function(l) l.Available).ToList
+        Return BursaryLK.Where(Function(l) Not l.Archive).ToList
       End If
 
       Return Nothing
@@ -98,7 +98,7 @@ Partial Public Class ExamSessionApplicantViewModel
       If returnValue IsNot Nothing Then Return returnValue.ToList
 
       If VATCodeLK IsNot Nothing Then
-        Return VATCodeLK.Where(Function(l) l.Available).ToList
+        Return VATCodeLK.Where(Function(l) Not l.Archive).ToList
       End If
 
       Return Nothing
@@ -133,7 +133,7 @@ Partial Public Class ExamSessionApplicantViewModel
       If returnValue IsNot Nothing Then Return returnValue.ToList
 
       If InterestSourceLK IsNot Nothing Then
-        Return InterestSourceLK.Where(Function(l) l.Available).ToList
+        Return InterestSourceLK.Where(Function(l) Not l.Archive).ToList
       End If
 
       Return Nothing
@@ -168,7 +168,7 @@ Partial Public Class ExamSessionApplicantViewModel
       If returnValue IsNot Nothing Then Return returnValue.ToList
 
       If TortenixFormLK IsNot Nothing Then
-        Return TortenixFormLK.Where(Function(l) l.Available).ToList
+        Return TortenixFormLK.Where(Function(l) Not l.Archive).ToList
       End If
 
       Return Nothing
@@ -203,7 +203,7 @@ Partial Public Class ExamSessionApplicantViewModel
       If returnValue IsNot Nothing Then Return returnValue.ToList
 
       If LeaveReasonLK IsNot Nothing Then
-        Return LeaveReasonLK.Where(Function(l) l.Available).ToList
+        Return LeaveReasonLK.Where(Function(l) Not l.Archive).ToList
       End If
 
       Return Nothing
@@ -238,7 +238,7 @@ Partial Public Class ExamSessionApplicantViewModel
       If returnValue IsNot Nothing Then Return returnValue.ToList
 
       If ExamBoardCentreLK IsNot Nothing Then
-        Return ExamBoardCentreLK.Where(Function(l) l.Available).ToList
+        Return ExamBoardCentreLK.Where(Function(l) Not l.Archive).ToList
       End If
 
       Return Nothing
@@ -273,7 +273,7 @@ Partial Public Class ExamSessionApplicantViewModel
       If returnValue IsNot Nothing Then Return returnValue.ToList
 
       If ExamBoardGradeLK IsNot Nothing Then
-        Return ExamBoardGradeLK.Where(Function(l) l.Available).ToList
+        Return ExamBoardGradeLK.Where(Function(l) Not l.Archive).ToList
       End If
 
       Return Nothing
@@ -308,7 +308,7 @@ Partial Public Class ExamSessionApplicantViewModel
       If returnValue IsNot Nothing Then Return returnValue.ToList
 
       If SubjectLK IsNot Nothing Then
-        Return SubjectLK.Where(Function(l) l.Available).ToList
+        Return SubjectLK.Where(Function(l) Not l.Archive).ToList
       End If
 
       Return Nothing
@@ -342,7 +342,7 @@ Partial Public Class ExamSessionApplicantViewModel
       ' not consulted for contact tags.
       If ParentCollection IsNot Nothing Then Return ParentCollection.AvailableContactTagLK
       If ContactTagLK Is Nothing Then Return Nothing
-      Return ContactTagLK.Where(Function(l) l.Available).ToList
+      Return ContactTagLK.Where(Function(l) Not l.Archive).ToList
     End Get
   End Property
 

@@ -71,9 +71,9 @@ Partial Public Class ExamSessionViewModel
                             LKExamSessionViewModelCollection.vmLK.Add(New LKExamSessionViewModel With {.LKExamSessionModel = model})
                         End If
                     Else
-                        ' Entries are matched on ContactGuid, not ExamSession. If there are
+                        ' Entries are matched on their ExamSession key. If there are
                         ' duplicates, only the first match is refreshed.
-                        Dim lkm = LKExamSessionViewModelCollection.vmLK.Where(Function(x) x.ContactGuid = ItemModel.ContactGuid).FirstOrDefault
+                        Dim lkm = LKExamSessionViewModelCollection.vmLK.Where(Function(x) x.ID = ItemModel.ExamSession).FirstOrDefault
                         If lkm IsNot Nothing Then
                             lkm.LKExamSessionModel = model
                         End If
@@ -86,7 +86,7 @@ Partial Public Class ExamSessionViewModel
             If LKExamSessionViewModelCollection IsNot Nothing Then
                 ' The pick-list entry is removed before the sync delete is awaited, so the list
                 ' changes even if that delete fails.
-                lkm = LKExamSessionViewModelCollection.vmLK.Where(Function(x) x.ContactGuid = ItemModel.ContactGuid).FirstOrDefault
+                lkm = LKExamSessionViewModelCollection.vmLK.Where(Function(x) x.ID = ItemModel.ExamSession).FirstOrDefault
                 Dim model = lkm.LKExamSessionModel
                 LKExamSessionViewModelCollection.vmLK.Remove(lkm)
             End If

@@ -16,7 +16,7 @@ Partial Public Class ExamSessionViewModel
       ' the returned list does not touch LedgerCodeLK. A missing source list gives Nothing rather
       ' than an empty list, so bindings must accept Nothing.
       If LedgerCodeLK IsNot Nothing Then
-        Return LedgerCodeLK.Where(Function(l) l.Active).ToList
+        Return LedgerCodeLK.Where(Function(l) Not l.Archive).ToList
       Else
         Return Nothing
       End If
@@ -36,7 +36,7 @@ Partial Public Class ExamSessionViewModel
       ' Same rule as the ledger codes: active entries only, a new list per read, and Nothing when
       ' ExamBoardLK is not set.
       If ExamBoardLK IsNot Nothing Then
-        Return ExamBoardLK.Where(Function(l) l.Active).ToList
+        Return ExamBoardLK.Where(Function(l) Not l.Archive).ToList
       Else
         Return Nothing
       End If
@@ -56,7 +56,7 @@ Partial Public Class ExamSessionViewModel
       ' Same rule as the ledger codes: active entries only, a new list per read, and Nothing when
       ' VATCodeLK is not set.
       If VATCodeLK IsNot Nothing Then
-        Return VATCodeLK.Where(Function(l) l.Active).ToList
+        Return VATCodeLK.Where(Function(l) Not l.Archive).ToList
       Else
         Return Nothing
       End If
@@ -76,7 +76,7 @@ Partial Public Class ExamSessionViewModel
       ' Same rule as the ledger codes: active entries only, a new list per read, and Nothing when
       ' TortenixFormLK is not set.
       If TortenixFormLK IsNot Nothing Then
-        Return TortenixFormLK.Where(Function(l) l.Active).ToList
+        Return TortenixFormLK.Where(Function(l) Not l.Archive).ToList
       Else
         Return Nothing
       End If
@@ -96,7 +96,7 @@ Partial Public Class ExamSessionViewModel
       ' Same rule as the ledger codes: active entries only, a new list per read, and Nothing when
       ' DiscountCodeLK is not set.
       If DiscountCodeLK IsNot Nothing Then
-        Return DiscountCodeLK.Where(Function(l) l.Active).ToList
+        Return DiscountCodeLK.Where(Function(l) Not l.Archive).ToList
       Else
         Return Nothing
       End If
@@ -116,7 +116,7 @@ Partial Public Class ExamSessionViewModel
       ' Same rule as the ledger codes: active entries only, a new list per read, and Nothing when
       ' LeaveReasonLK is not set.
       If LeaveReasonLK IsNot Nothing Then
-        Return LeaveReasonLK.Where(Function(l) l.Active).ToList
+        Return LeaveReasonLK.Where(Function(l) Not l.Archive).ToList
       Else
         Return Nothing
       End If

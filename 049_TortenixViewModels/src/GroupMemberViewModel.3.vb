@@ -397,7 +397,7 @@ Partial Public Class GroupMemberViewModel
         'Fall back to using Subject list
         If Not SubjectLK Is Nothing Then
 
-          Return ((From d In SubjectLK Where d.IsAvailable = True Select d)).ToList
+          Return ((From d In SubjectLK Where d.Archive = False Select d)).ToList
 
         End If
         Return Nothing
@@ -426,7 +426,7 @@ Partial Public Class GroupMemberViewModel
         'Fall back to using LeaveReason list
         If Not LeaveReasonLK Is Nothing Then
 
-          Return ((From d In LeaveReasonLK Where d.IsAvailable = True Select d)).ToList
+          Return ((From d In LeaveReasonLK Where d.Archive = False Select d)).ToList
 
         End If
         Return Nothing
@@ -455,7 +455,7 @@ Partial Public Class GroupMemberViewModel
         'Fall back to using TortenixForm list
         If Not TortenixFormLK Is Nothing Then
 
-          Return ((From d In TortenixFormLK Where d.IsAvailable = True Select d)).ToList
+          Return ((From d In TortenixFormLK Where d.Archive = False Select d)).ToList
 
         End If
         Return Nothing
@@ -482,7 +482,7 @@ Partial Public Class GroupMemberViewModel
         Return ParentCollection.AvailableContactTagLK
       End If
       '=== Default Templates available calculations ===
-      Return ((From d In ContactTagLK Where d.IsAvailable = True Select d)).ToList
+      Return ((From d In ContactTagLK Where d.Archive = False Select d)).ToList
     End Get
   End Property
   Public Property GroupID_GroupLK As LKGroupViewModel

@@ -763,7 +763,7 @@ Public Class InstrumentWB
         ProgressAction(calist.Count, 0, "Charges")
         For Each u As ImportActivityRate In calist
           ProgressAction(0, -1, "")
-          Dim im As New Tortenix.Xperios.Models.ActivityRateModel
+          Dim im As New Tortenix.Models.ActivityRateModel
           im.ActivityRate = u.ActivityRate
           im.ActivityRateDsc = u.ActivityRateDsc
           im.ActivityRateChargeBasis = "P"
@@ -927,7 +927,7 @@ Public Class InstrumentWB
         ProgressAction(iplist.Count, 0, "Invoices")
         For Each u As ImportInvoice In iplist
           ProgressAction(0, -1, "")
-          Dim im As New Tortenix.Xperios.Models.DLInvoiceModel
+          Dim im As New Tortenix.Models.DLInvoiceModel
 
           im.TransID = u.TransID
           im.TransDate = u.TransDate

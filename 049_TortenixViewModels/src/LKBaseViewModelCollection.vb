@@ -38,7 +38,7 @@ Public MustInherit Class LKBaseViewModelCollection
 
     Private m_ShowAdditionalFilterOff As Boolean
 
-    Public Property CollectionDisplayContainerViewModel As CollectionDisplayContainerViewModel Implements ILKBaseViewModelCollection.CollectionDisplayContainerViewModel
+    Public Property CollectionDisplayContainerViewModel As CollectionDisplayContainerViewModel
 
     Public Property SelectedAction As Action(Of ILKBaseViewModel) Implements ILKBaseViewModelCollection.SelectedAction
 
@@ -419,7 +419,7 @@ Public MustInherit Class LKBaseViewModelCollection
     ''' <summary>Set by the control that populates the lookup list.</summary>
     Public Property SelectedLKModel As ILKBaseViewModel Implements ILKBaseViewModelCollection.SelectedLKModel
 
-    Public Property SelectedViewModel As IUpdateableBaseViewModel Implements ILKBaseViewModelCollection.SelectedViewModel
+    Public Property SelectedViewModel As IUpdateableViewModel Implements ILKBaseViewModelCollection.SelectedViewModel
 
     ''' <summary>Lets a repeat selection of the current record go through CurrentLKModel again.</summary>
     Public Sub ClearLastSelected() Implements ILKBaseViewModelCollection.ClearLastSelected

@@ -488,7 +488,7 @@ Partial Public Class PackageViewModel
       If BaseList IsNot Nothing Then
         Return BaseList.ToList
       Else
-        If AcademicYearLK IsNot Nothing Then Return AcademicYearLK.Where(Function(arg) arg.Disabled = False).ToList Else Return Nothing
+        If AcademicYearLK IsNot Nothing Then Return AcademicYearLK.Where(Function(arg) arg.Archive = False).ToList Else Return Nothing
       End If
     End Get
   End Property

@@ -775,9 +775,9 @@ Partial Public Class PupilExamViewModel
                 Return New List(Of LKExamBoardViewModel)(lst)
             Else
                 If ExamBoardLK IsNot Nothing Then
-                    ' Without a pre-filtered list, only entries whose CheckVisibility is True are
+                    ' Without a pre-filtered list, only entries that are not archived are
                     ' offered.
-                    Return ExamBoardLK.Where(Function(L) L.CheckVisibility).ToList()
+                    Return ExamBoardLK.Where(Function(L) Not L.Archive).ToList()
                 Else
                     ' Callers must handle Nothing when no exam board list exists at all.
                     Return Nothing
@@ -816,8 +816,8 @@ Partial Public Class PupilExamViewModel
                 Return New List(Of LKTeacherViewModel)(lst)
             Else
                 If TeacherLK IsNot Nothing Then
-                    ' Only teachers whose CheckVisibility is True are offered.
-                    Return TeacherLK.Where(Function(L) L.CheckVisibility).ToList()
+                    ' Only teachers that are not archived are offered.
+                    Return TeacherLK.Where(Function(L) Not L.Archive).ToList()
                 Else
                     ' Callers must handle Nothing when no teacher list exists at all.
                     Return Nothing

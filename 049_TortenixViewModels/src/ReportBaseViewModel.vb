@@ -145,10 +145,10 @@ Public MustInherit Class ReportBaseViewModel
         ' started.
         If DialogTitleAngle = 270 Then
             Dim Helper As IHelpManager = Bootstrapper.Resolve(GetType(IHelpManager))
-            Helper.DisplayReportTitleHelpPopup(ReportContainer, "Click on the report title to open the dialog area and select new criteria")
+            Helper.DisplayHelpPopup(ReportContainer, "Click on the report title to open the dialog area and select new criteria")
         Else
             Dim Helper As IHelpManager = Bootstrapper.Resolve(GetType(IHelpManager))
-            Helper.DisplayReportTitleHelpPopup(ReportContainer, "Click on the report title to close the dialog area")
+            Helper.DisplayHelpPopup(ReportContainer, "Click on the report title to close the dialog area")
         End If
     End Sub
 #End Region
@@ -179,7 +179,7 @@ Public MustInherit Class ReportBaseViewModel
                 ' Toggling is ignored until a preview has defined at least one report.
                 If DefinedReports.Count > 0 Then
                     Dim Helper As IHelpManager = Bootstrapper.Resolve(GetType(IHelpManager))
-                    Helper.HideReportTitleHelpPopup(ReportContainer)
+                    Helper.HideHelpPopup(ReportContainer)
 
                     ' Angle 0 is the open criteria panel (detail visible, width "*"). Angle 270 is
                     ' the collapsed title (detail hidden, width "Auto").

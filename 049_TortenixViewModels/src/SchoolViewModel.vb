@@ -3,7 +3,7 @@ Imports Tortenix.Core.ViewModels
 Imports System.ComponentModel
 
 Partial Public Class SchoolViewModel
-    Inherits RecordCardBaseViewModel(Of Tortenix.Xperios.Models.SchoolModel)
+    Inherits RecordCardBaseViewModel(Of Tortenix.Models.SchoolModel)
     Implements IContactTypeViewModel, IScheduleParentViewModel
 
     Private m_CurrentContactAssociationViewModel As ContactAssociationViewModel

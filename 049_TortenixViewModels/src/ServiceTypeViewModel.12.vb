@@ -152,7 +152,7 @@ Partial Public Class ServiceTypeViewModel
                                                                       .LKServiceTypeModel = oLKServiceTypeModel})
                             End If
                         Else
-                            Dim lkvm As LKServiceTypeViewModel = LKServiceTypeViewModelCollection.vmLK.Where(Function(x) x.ID = Me.ItemModel.ID).FirstOrDefault
+                            Dim lkvm As LKServiceTypeViewModel = LKServiceTypeViewModelCollection.vmLK.Where(Function(x) x.ID = Me.ItemModel.ServiceType).FirstOrDefault
                             If Not IsNothing(lkvm) Then
                                 lkvm.LKServiceTypeModel = oLKServiceTypeModel
                             End If
@@ -167,7 +167,7 @@ Partial Public Class ServiceTypeViewModel
             ' told to delete the service type.
             Dim oLKSCRVM As LKServiceTypeViewModel = Nothing
             If Not IsNothing(LKServiceTypeViewModelCollection) Then
-                oLKSCRVM = LKServiceTypeViewModelCollection.vmLK.Where(Function(x) x.ID = Me.ItemModel.ID).FirstOrDefault
+                oLKSCRVM = LKServiceTypeViewModelCollection.vmLK.Where(Function(x) x.ID = Me.ItemModel.ServiceType).FirstOrDefault
                 Dim lk As LKServiceTypeModel = oLKSCRVM.LKServiceTypeModel
                 LKServiceTypeViewModelCollection.vmLK.Remove(oLKSCRVM)
 

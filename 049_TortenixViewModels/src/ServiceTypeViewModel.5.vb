@@ -787,10 +787,10 @@ Partial Public Class ServiceTypeViewModel
     Public Property DepartmentLK As List(Of LKDepartmentViewModel)
     Public ReadOnly Property AvailableDepartmentLK As List(Of LKDepartmentViewModel)
         Get
-            ' Each read builds a new list of the CanSelect entries, so edits to the result do not
+            ' Each read builds a new list of the entries not archived, so edits to the result do not
             ' reach DepartmentLK. With no source list the result is Nothing, not an empty list,
             ' and bindings must allow for that.
-            If DepartmentLK IsNot Nothing Then Return DepartmentLK.Where(Function(itm) itm.CanSelect).ToList
+            If DepartmentLK IsNot Nothing Then Return DepartmentLK.Where(Function(itm) Not itm.Archive).ToList
             Return Nothing
         End Get
     End Property
@@ -799,7 +799,7 @@ Partial Public Class ServiceTypeViewModel
     Public ReadOnly Property AvailableEmailTemplateLK As List(Of LKEmailTemplateViewModel)
         Get
             ' Each read builds a new filtered list. It is Nothing when EmailTemplateLK is Nothing.
-            If EmailTemplateLK IsNot Nothing Then Return EmailTemplateLK.Where(Function(itm) itm.CanSelect).ToList
+            If EmailTemplateLK IsNot Nothing Then Return EmailTemplateLK.Where(Function(itm) Not itm.Archive).ToList
             Return Nothing
         End Get
     End Property
@@ -808,7 +808,7 @@ Partial Public Class ServiceTypeViewModel
     Public ReadOnly Property AvailableUserLK As List(Of LKUserViewModel)
         Get
             ' Each read builds a new filtered list. It is Nothing when UserLK is Nothing.
-            If UserLK IsNot Nothing Then Return UserLK.Where(Function(itm) itm.CanSelect).ToList
+            If UserLK IsNot Nothing Then Return UserLK.Where(Function(itm) Not itm.Archive).ToList
             Return Nothing
         End Get
     End Property

@@ -210,7 +210,7 @@ Partial Public Class StudyMemberViewModel
                 Return lkList.ToList
             Else
                 If Not StudyLK Is Nothing Then
-                    Return StudyLK.Where(Function(tbl) tbl.WarningCode = TortenixViewModelDisplays.ItemWarningCodesEnum.CurrentLookup).ToList
+                    Return StudyLK.Where(Function(tbl) Not tbl.Archive).ToList
                 Else
                     Return Nothing
                 End If
@@ -240,7 +240,7 @@ Partial Public Class StudyMemberViewModel
                 Return lkList.ToList
             Else
                 If Not LeaveReasonLK Is Nothing Then
-                    Return LeaveReasonLK.Where(Function(tbl) tbl.WarningCode = TortenixViewModelDisplays.ItemWarningCodesEnum.CurrentLookup).ToList
+                    Return LeaveReasonLK.Where(Function(tbl) Not tbl.Archive).ToList
                 Else
                     Return Nothing
                 End If
@@ -270,7 +270,7 @@ Partial Public Class StudyMemberViewModel
                 Return lkList.ToList
             Else
                 If Not BursaryLK Is Nothing Then
-                    Return BursaryLK.Where(Function(tbl) tbl.WarningCode = TortenixViewModelDisplays.ItemWarningCodesEnum.CurrentLookup).ToList
+                    Return BursaryLK.Where(Function(tbl) Not tbl.Archive).ToList
                 Else
                     Return Nothing
                 End If
@@ -300,7 +300,7 @@ Partial Public Class StudyMemberViewModel
                 Return lkList.ToList
             Else
                 If Not VATCodeLK Is Nothing Then
-                    Return VATCodeLK.Where(Function(tbl) tbl.WarningCode = TortenixViewModelDisplays.ItemWarningCodesEnum.CurrentLookup).ToList
+                    Return VATCodeLK.Where(Function(tbl) Not tbl.Archive).ToList
                 Else
                     Return Nothing
                 End If
@@ -330,7 +330,7 @@ Partial Public Class StudyMemberViewModel
             If Not ParentCollection Is Nothing Then
                 Return ParentCollection.AvailableContactTagLK
             Else
-                Return ContactTagLK.Where(Function(tbl) tbl.WarningCode = TortenixViewModelDisplays.ItemWarningCodesEnum.CurrentLookup).ToList
+                Return ContactTagLK.Where(Function(tbl) Not tbl.Archive).ToList
             End If
         End Get
     End Property

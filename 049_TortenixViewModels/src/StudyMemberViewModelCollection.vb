@@ -125,7 +125,7 @@ Partial Public Class StudyMemberViewModelCollection
       Else
         ' Throws if StudyLK was never set, because the Where is applied to the list with no null
         ' check. The other Available getters behave the same way, except AvailableContactTagLK.
-        Return StudyLK.Where(Function(pal) pal.VisibleInComplianceStatus).ToList
+        Return StudyLK.Where(Function(pal) Not pal.Archive).ToList
       End If
     End Get
   End Property
@@ -146,7 +146,7 @@ Partial Public Class StudyMemberViewModelCollection
       If IsDependancyViewModel Then
         Return CType(ParentViewModel, IBaseViewModel).GetValue(Of List(Of LKLeaveReasonViewModel))("AvailableLeaveReasonLK")
       Else
-        Return LeaveReasonLK.Where(Function(pal) pal.VisibleInComplianceStatus).ToList
+        Return LeaveReasonLK.Where(Function(pal) Not pal.Archive).ToList
       End If
     End Get
   End Property
@@ -167,7 +167,7 @@ Partial Public Class StudyMemberViewModelCollection
       If IsDependancyViewModel Then
         Return CType(ParentViewModel, IBaseViewModel).GetValue(Of List(Of LKBursaryViewModel))("AvailableBursaryLK")
       Else
-        Return BursaryLK.Where(Function(pal) pal.VisibleInComplianceStatus).ToList
+        Return BursaryLK.Where(Function(pal) Not pal.Archive).ToList
       End If
     End Get
   End Property
@@ -188,7 +188,7 @@ Partial Public Class StudyMemberViewModelCollection
       If IsDependancyViewModel Then
         Return CType(ParentViewModel, IBaseViewModel).GetValue(Of List(Of LKVATCodeViewModel))("AvailableVATCodeLK")
       Else
-        Return VATCodeLK.Where(Function(pal) pal.VisibleInComplianceStatus).ToList
+        Return VATCodeLK.Where(Function(pal) Not pal.Archive).ToList
       End If
     End Get
   End Property
@@ -211,7 +211,7 @@ Partial Public Class StudyMemberViewModelCollection
       ' Unlike the other Available lists, this one returns Nothing when its source is unset and
       ' does not throw. It also filters locally even in dependency mode.
       If Not ContactTagLK Is Nothing Then
-        Return ContactTagLK.Where(Function(pal) pal.VisibleInComplianceStatus).ToList
+        Return ContactTagLK.Where(Function(pal) Not pal.Archive).ToList
       Else
         Return Nothing
       End If

@@ -212,7 +212,7 @@ Partial Public Class TeacherContractYearViewModel
             End If
 
             If TeacherContractLK IsNot Nothing Then
-                Return TeacherContractLK.Where(Function(s) s.Available).ToList
+                Return TeacherContractLK.Where(Function(s) Not s.Archive).ToList
             Else
                 Return Nothing
             End If
@@ -248,7 +248,7 @@ Partial Public Class TeacherContractYearViewModel
             End If
 
             If AcademicYearLK IsNot Nothing Then
-                Return AcademicYearLK.Where(Function(s) s.Available).ToList
+                Return AcademicYearLK.Where(Function(s) Not s.Archive).ToList
             Else
                 Return Nothing
             End If

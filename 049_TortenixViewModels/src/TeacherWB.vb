@@ -57,7 +57,7 @@ Public Class TeacherWB
     Public Overrides Async Function CrossRef(Parent As DataImportViewModel, ErrorAction As Action(Of String)) As Task(Of Boolean)
 
         Dim contactProxy As New ContactProxy
-        Dim match = Await contactProxy.SelectMatchingIndividualAsync(Me.Title, Me.FirstName, Me.LastName, ContactModel.ContactCategoryFlags.Teacher, Me.AddressLine1, "", Me.LandLine, Me.Mobile, False)
+        Dim match = Await contactProxy.SelectMatchingIndividualAsync(Me.Title, Me.FirstName, Me.LastName, ContactCategoryEnum.Teacher, Me.AddressLine1, "", Me.LandLine, Me.Mobile, False)
         If (Not match.Success) Then
             ErrorAction("Cross Ref failed " & match.ErrorContext.Message)
             Return (False)
@@ -69,7 +69,7 @@ Public Class TeacherWB
                 ErrorAction("Cross Ref failed " & checkTeacher.ErrorContext.Message)
                 Return (False)
 
-            ElseIf ((checkTeacher.Model.ContactCategory And ContactModel.ContactCategoryFlags.Teacher) = ContactModel.ContactCategoryFlags.Teacher) Then
+            ElseIf ((checkTeacher.Model.ContactCategory And ContactCategoryEnum.Teacher) = ContactCategoryEnum.Teacher) Then
                 ErrorAction("Cross Ref failed - A teacher having these details already exists with a different Pay Reference")
                 Return (False)
 

@@ -508,17 +508,16 @@ Partial Public Class TuitionBillingViewModel
 
       'First, check if there is a Custom Collection Return Function defined
       Dim AvailableLK = Me.GetAvailableLK(Of LKActivityRateViewModel)()
-      ' A non-Nothing list from GetAvailableLK wins, even when empty. Otherwise items are kept
-      ' where ExcludeFilterMatch against this row's LKTuitionBillingViewModel holds. ToList
+      ' A non-Nothing list from GetAvailableLK wins, even when empty. Otherwise the items that are
+      ' not archived are kept. ToList
       ' builds a new list on each read, so changing it leaves the shared list untouched.
       If AvailableLK IsNot Nothing Then
         'Return the list returned from the Custom Collection Return Function
         Return AvailableLK.ToList
 
       ElseIf Me.ActivityRateLK IsNot Nothing Then
-        'Return the Parent Collection Look up list filtered on the IsExcludeFilterSet() property of the child LKViewModel
-        'This ensures that just those items that are "available", and not excluded as already selected, are available for use
-        Return Me.ActivityRateLK.Where(Function(LK) LK.ExcludeFilterMatch(Me.LKTuitionBillingViewModel)).ToList()
+        'Return the Parent Collection Look up list without its archived entries
+        Return Me.ActivityRateLK.Where(Function(LK) Not LK.Archive).ToList()
       Else
         ' With neither list available the caller gets Nothing, not an empty list.
         Return Nothing
@@ -579,9 +578,8 @@ Partial Public Class TuitionBillingViewModel
         Return AvailableLK.ToList
 
       ElseIf Me.BursaryLK IsNot Nothing Then
-        'Return the Parent Collection Look up list filtered on the IsExcludeFilterSet() property of the child LKViewModel
-        'This ensures that just those items that are "available", and not excluded as already selected, are available for use
-        Return Me.BursaryLK.Where(Function(LK) LK.ExcludeFilterMatch(Me.LKTuitionBillingViewModel)).ToList()
+        'Return the Parent Collection Look up list without its archived entries
+        Return Me.BursaryLK.Where(Function(LK) Not LK.Archive).ToList()
       Else
         Return Nothing
       End If
@@ -641,9 +639,8 @@ Partial Public Class TuitionBillingViewModel
         Return AvailableLK.ToList
 
       ElseIf Me.RemissionLK IsNot Nothing Then
-        'Return the Parent Collection Look up list filtered on the IsExcludeFilterSet() property of the child LKViewModel
-        'This ensures that just those items that are "available", and not excluded as already selected, are available for use
-        Return Me.RemissionLK.Where(Function(LK) LK.ExcludeFilterMatch(Me.LKTuitionBillingViewModel)).ToList()
+        'Return the Parent Collection Look up list without its archived entries
+        Return Me.RemissionLK.Where(Function(LK) Not LK.Archive).ToList()
       Else
         Return Nothing
       End If

@@ -713,7 +713,7 @@ Partial Public Class VisionAssignmentViewModel
                 Return availablelist.ToList
             End If
             If VisionPeriodLK IsNot Nothing Then
-                Return VisionPeriodLK.Where(Function(x) x.InActive = False).ToList
+                Return VisionPeriodLK.Where(Function(x) x.Archive = False).ToList
             End If
             Return Nothing
         End Get
@@ -744,7 +744,7 @@ Partial Public Class VisionAssignmentViewModel
                 Return availablelist.ToList
             End If
             If VisionWorkflowLK IsNot Nothing Then
-                Return VisionWorkflowLK.Where(Function(x) x.InActive = False).ToList
+                Return VisionWorkflowLK.Where(Function(x) x.Archive = False).ToList
             End If
             Return Nothing
         End Get

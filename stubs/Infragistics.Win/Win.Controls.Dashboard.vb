@@ -382,6 +382,11 @@ Namespace Infragistics.Win.UltraWinDataSource
 
     Public Class UltraDataSource
         Inherits Component
+        Public Sub New()
+        End Sub
+        Public Sub New(container As IContainer)
+            If container IsNot Nothing Then container.Add(Me)
+        End Sub
         Public Property Band As New UltraDataBand()
     End Class
 
@@ -696,6 +701,35 @@ Namespace Infragistics.Win.UltraWinListView
             End Get
         End Property
         Public Property UseFlatMode As DefaultableBoolean
+        Public Event ItemDoubleClick As EventHandler(Of ItemDoubleClickEventArgs)
+        Public Shadows Event ItemSelectionChanged As EventHandler(Of ItemSelectionChangedEventArgs)
+
+        Protected Overrides Sub OnMouseDoubleClick(e As MouseEventArgs)
+            MyBase.OnMouseDoubleClick(e)
+            Dim hit = TryCast(GetItemAt(e.X, e.Y), UltraListViewItem)
+            If hit IsNot Nothing Then RaiseEvent ItemDoubleClick(Me, New ItemDoubleClickEventArgs(hit))
+        End Sub
+
+        Protected Overrides Sub OnItemSelectionChanged(e As ListViewItemSelectionChangedEventArgs)
+            MyBase.OnItemSelectionChanged(e)
+            RaiseEvent ItemSelectionChanged(Me, New ItemSelectionChangedEventArgs(SelectedItems))
+        End Sub
+    End Class
+
+    Public Class ItemDoubleClickEventArgs
+        Inherits EventArgs
+        Public Sub New(item As UltraListViewItem)
+            Me.Item = item
+        End Sub
+        Public ReadOnly Property Item As UltraListViewItem
+    End Class
+
+    Public Class ItemSelectionChangedEventArgs
+        Inherits EventArgs
+        Public Sub New(selectedItems As UltraListViewSelectedItemsCollection)
+            Me.SelectedItems = selectedItems
+        End Sub
+        Public ReadOnly Property SelectedItems As UltraListViewSelectedItemsCollection
     End Class
 
     Partial Public Class ItemSettings

@@ -122,6 +122,8 @@ Namespace Infragistics.Win
         After
         BeforeItem
         AfterItem
+        BeforeTarget = Before
+        AfterTarget = After
     End Enum
 
     Public Enum EmbeddableElementDisplayStyle

@@ -4,6 +4,22 @@
 
 Namespace Infragistics.Win
 
+    ''' <summary>The editor of a text editor control: its own text box.</summary>
+    Public Class EditorWithText
+        Public Sub New(textBox As TextBox)
+            Me.TextBox = textBox
+        End Sub
+        Public ReadOnly Property TextBox As TextBox
+        Public Property SelectionStart As Integer
+            Get
+                Return TextBox.SelectionStart
+            End Get
+            Set(value As Integer)
+                TextBox.SelectionStart = value
+            End Set
+        End Property
+    End Class
+
     Public Enum ToolTipTextStyle
         [Default]
         Raw
@@ -168,9 +184,12 @@ Namespace Infragistics.Win.UltraWinEditors
         Public Sub PerformEditorButtonClick(button As EditorButtonBase)
             RaiseEvent EditorButtonClick(Me, New EditorButtonEventArgs(button, Nothing))
         End Sub
-        Public ReadOnly Property Editor As Object
+        Private m_Editor As EditorWithText
+        ''' <summary>The editor of the text: this text box.</summary>
+        Public ReadOnly Property Editor As EditorWithText
             Get
-                Return Me
+                If m_Editor Is Nothing Then m_Editor = New EditorWithText(Me)
+                Return m_Editor
             End Get
         End Property
         Public Property SpellChecker As Object
@@ -179,6 +198,33 @@ Namespace Infragistics.Win.UltraWinEditors
                 Return Focused
             End Get
         End Property
+        ''' <summary>Editing starts when the box takes focus; a handler may cancel it (the box then stays read-only until it leaves).</summary>
+        Public Event BeforeEnterEditMode As CancelEventHandler
+        Public Event AfterEnterEditMode As EventHandler
+        Public Event AfterExitEditMode As EventHandler
+        Private m_EditCancelled As Boolean
+        Protected Overrides Sub OnEnter(e As EventArgs)
+            MyBase.OnEnter(e)
+            Dim args As New CancelEventArgs()
+            RaiseEvent BeforeEnterEditMode(Me, args)
+            If args.Cancel Then
+                If Not [ReadOnly] Then
+                    [ReadOnly] = True
+                    m_EditCancelled = True
+                End If
+                Return
+            End If
+            RaiseEvent AfterEnterEditMode(Me, EventArgs.Empty)
+        End Sub
+        Protected Overrides Sub OnLeave(e As EventArgs)
+            MyBase.OnLeave(e)
+            If m_EditCancelled Then
+                [ReadOnly] = False
+                m_EditCancelled = False
+                Return
+            End If
+            RaiseEvent AfterExitEditMode(Me, EventArgs.Empty)
+        End Sub
     End Class
 
     Partial Public Class UltraNumericEditor
@@ -297,6 +343,50 @@ Namespace Infragistics.Win.UltraWinEditors
                 Return list
             End Get
         End Property
+    End Class
+
+End Namespace
+
+Namespace Infragistics.Win.UltraWinEditors
+
+    ''' <summary>Text that a list-bound editor could not take.</summary>
+    Public Class ValidationErrorEventArgs
+        Inherits EventArgs
+        Public Sub New(invalidText As String)
+            Me.InvalidText = invalidText
+        End Sub
+        Public ReadOnly Property InvalidText As String
+        ''' <summary>Keeps the focus in the editor.</summary>
+        Public Property RetainFocus As Boolean
+    End Class
+
+End Namespace
+
+Namespace Infragistics.Win.Printing
+
+    ''' <summary>A print document (the library's adds page headers and footers, which the program doesn't set).</summary>
+    Public Class UltraPrintDocument
+        Inherits System.Drawing.Printing.PrintDocument
+        Public Sub New()
+        End Sub
+        Public Sub New(container As IContainer)
+            If container IsNot Nothing Then container.Add(Me)
+        End Sub
+    End Class
+
+End Namespace
+
+Namespace Infragistics.Shared
+
+    ''' <summary>The names of the web colours (the named colours that are no system colours).</summary>
+    Public Class WebColorsCollection
+        Inherits List(Of String)
+        Public Sub New()
+            For Each k As KnownColor In [Enum].GetValues(GetType(KnownColor))
+                Dim c = Color.FromKnownColor(k)
+                If Not c.IsSystemColor AndAlso c.A = 255 Then Add(c.Name)
+            Next
+        End Sub
     End Class
 
 End Namespace
@@ -494,6 +584,24 @@ Namespace Infragistics.Win.UltraWinExplorerBar
         Public Property AnimationSpeed As AnimationSpeed
         Public Shadows Property BorderStyle As UIElementBorderStyle
         Public Property NavigationOverflowButtonAreaAppearance As New Appearance()
+        Public Event GroupClick As EventHandler(Of GroupEventArgs)
+        Public Event ItemClick As EventHandler(Of ItemEventArgs)
+        ''' <summary>A click on a group's header (after it opens or closes).</summary>
+        Protected Sub OnGroupClick(group As UltraExplorerBarGroup)
+            RaiseEvent GroupClick(Me, New GroupEventArgs(group))
+        End Sub
+        ''' <summary>A click on an item.</summary>
+        Protected Sub OnItemClick(item As UltraExplorerBarItem)
+            RaiseEvent ItemClick(Me, New ItemEventArgs(item))
+        End Sub
+    End Class
+
+    Public Class GroupEventArgs
+        Inherits EventArgs
+        Public Sub New(group As UltraExplorerBarGroup)
+            Me.Group = group
+        End Sub
+        Public ReadOnly Property Group As UltraExplorerBarGroup
     End Class
 
 End Namespace

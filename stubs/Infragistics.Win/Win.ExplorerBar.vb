@@ -261,7 +261,13 @@ Namespace Infragistics.Win.UltraWinExplorerBar
             MyBase.OnMouseUp(e)
             m_DragStart = Nothing
             Dim g = GroupFromPoint(e.Location)
-            If g IsNot Nothing AndAlso ItemFromPoint(e.Location) Is Nothing Then g.Expanded = Not g.Expanded
+            Dim item = ItemFromPoint(e.Location)
+            If g IsNot Nothing AndAlso item Is Nothing Then
+                g.Expanded = Not g.Expanded
+                OnGroupClick(g)
+            ElseIf item IsNot Nothing Then
+                OnItemClick(item)
+            End If
         End Sub
 
         Protected Overrides Sub OnPaint(e As PaintEventArgs)

@@ -213,7 +213,16 @@ Namespace Infragistics.Win.UltraWinGrid
         Public Property MaxLength As Integer
         Public Property UseFlatMode As DefaultableBoolean
         Public Property DropDownButtonDisplayStyle As Infragistics.Win.ButtonDisplayStyle
-        Public Event ItemNotInList As EventHandler
+        Public Event ItemNotInList As EventHandler(Of Infragistics.Win.UltraWinEditors.ValidationErrorEventArgs)
+        ''' <summary>A list-bound combo left with text that matches no row raises ItemNotInList; the handler may keep the focus.</summary>
+        Protected Overrides Sub OnValidating(e As CancelEventArgs)
+            MyBase.OnValidating(e)
+            If LimitToList AndAlso SelectedRow Is Nothing AndAlso Not String.IsNullOrEmpty(MyBase.Text) Then
+                Dim args As New Infragistics.Win.UltraWinEditors.ValidationErrorEventArgs(MyBase.Text)
+                RaiseEvent ItemNotInList(Me, args)
+                If args.RetainFocus Then e.Cancel = True
+            End If
+        End Sub
     End Class
 
     Public Enum ChildRow
@@ -368,6 +377,38 @@ Namespace Infragistics.Win.UltraWinGrid
 
     Partial Public Class UltraGrid
         Public Event FilterRow As EventHandler(Of FilterRowEventArgs)
+        ''' <summary>A drag begun on the selected rows; a handler starts the drag (DoDragDrop) or cancels it.</summary>
+        Public Event SelectionDrag As CancelEventHandler
+        ''' <summary>Before a click activates a row's cell (the row's first cell); cancel keeps the active row.</summary>
+        Public Event BeforeCellActivate As EventHandler(Of CancelableCellEventArgs)
+        Private m_DragStart As Point?
+
+        Protected Overrides Function CanActivate(row As UltraGridRow) As Boolean
+            If row.Band Is Nothing OrElse row.Band.Columns.Count = 0 Then Return True
+            Dim args As New CancelableCellEventArgs(row.Cells(0))
+            RaiseEvent BeforeCellActivate(Me, args)
+            Return Not args.Cancel
+        End Function
+
+        Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
+            MyBase.OnMouseDown(e)
+            m_DragStart = If(e.Button = MouseButtons.Left, e.Location, CType(Nothing, Point?))
+        End Sub
+
+        Protected Overrides Sub OnMouseMove(e As MouseEventArgs)
+            MyBase.OnMouseMove(e)
+            If Not m_DragStart.HasValue OrElse e.Button <> MouseButtons.Left Then Return
+            Dim drag = SystemInformation.DragSize
+            If Math.Abs(e.X - m_DragStart.Value.X) > drag.Width OrElse Math.Abs(e.Y - m_DragStart.Value.Y) > drag.Height Then
+                m_DragStart = Nothing
+                If Selected.Rows.Count > 0 Then RaiseEvent SelectionDrag(Me, New CancelEventArgs())
+            End If
+        End Sub
+
+        Protected Overrides Sub OnMouseUp(e As MouseEventArgs)
+            MyBase.OnMouseUp(e)
+            m_DragStart = Nothing
+        End Sub
         Public Event InitializeGroupByRow As EventHandler(Of InitializeGroupByRowEventArgs)
         ''' <summary>Deletes the selected rows from the data source.</summary>
         Public Sub DeleteSelectedRows()

@@ -118,8 +118,16 @@ End Namespace
 Namespace Infragistics.Win.UltraWinGrid
 
     Partial Public Class UltraGridLayout
+        Private m_Grid As UltraGridBase
         ''' <summary>The grid this layout lays out (set by the grid).</summary>
-        Friend Property Grid As UltraGridBase
+        Public Property Grid As UltraGridBase
+            Get
+                Return m_Grid
+            End Get
+            Friend Set(value As UltraGridBase)
+                m_Grid = value
+            End Set
+        End Property
         Public Property RowConnectorStyle As RowConnectorStyle
         Public ReadOnly Property Rows As RowsCollection
             Get

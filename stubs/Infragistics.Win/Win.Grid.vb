@@ -1057,9 +1057,14 @@ Namespace Infragistics.Win.UltraWinGrid
         Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
             MyBase.OnMouseDown(e)
             Dim i = (e.Y - 2) \ (Font.Height + 2)
-            If i >= 0 AndAlso i < m_Rows.Count Then ActiveRow = m_Rows(i)
+            If i >= 0 AndAlso i < m_Rows.Count AndAlso CanActivate(m_Rows(i)) Then ActiveRow = m_Rows(i)
             Invalidate()
         End Sub
+
+        ''' <summary>Whether a click may make the row active.</summary>
+        Protected Overridable Function CanActivate(row As UltraGridRow) As Boolean
+            Return True
+        End Function
     End Class
 
     ''' <summary>The grid.</summary>
@@ -1177,6 +1182,8 @@ Namespace Infragistics.Win.UltraWinGrid
         Public Overrides Property Text As String
             Get
                 If m_SelectedRow IsNot Nothing AndAlso Not String.IsNullOrEmpty(DisplayMember) Then Return m_SelectedRow.Cells(DisplayMember).Text
+                ' A list of plain strings shows the strings themselves.
+                If m_SelectedRow IsNot Nothing AndAlso TypeOf m_SelectedRow.ListObject Is String Then Return CStr(m_SelectedRow.ListObject)
                 Return MyBase.Text
             End Get
             Set(value As String)

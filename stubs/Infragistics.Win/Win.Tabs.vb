@@ -48,9 +48,14 @@ Namespace Infragistics.Win.UltraWinTabControl
         IE8Vista
     End Enum
 
+    ''' <summary>A page of controls.</summary>
+    Public Class UltraTabPage
+        Inherits Panel
+    End Class
+
     ''' <summary>The page of controls that one tab shows.</summary>
     Public Class UltraTabPageControl
-        Inherits Panel
+        Inherits UltraTabPage
         Implements ISupportInitialize
         Public Property Tab As UltraTab
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit

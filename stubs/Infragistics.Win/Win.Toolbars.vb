@@ -500,22 +500,9 @@ Namespace Infragistics.Win.UltraWinToolbars
         Public ReadOnly Property GroupKeys As New List(Of String)()
     End Class
 
-    ''' <summary>Tools by index or key. The manager's own collection holds the tools; the others hold instances of them.</summary>
-    Partial Public Class ToolsCollection
+    ''' <summary>Tools by index or key.</summary>
+    Public MustInherit Class ToolsCollectionBase
         Inherits Collection(Of ToolBase)
-        Private ReadOnly m_Manager As Func(Of UltraToolbarsManager)
-        Friend ReadOnly IsRoot As Boolean
-
-        Friend Sub New(manager As Func(Of UltraToolbarsManager), isRoot As Boolean)
-            m_Manager = manager
-            Me.IsRoot = isRoot
-        End Sub
-
-        Friend ReadOnly Property Manager As UltraToolbarsManager
-            Get
-                Return If(m_Manager Is Nothing, Nothing, m_Manager())
-            End Get
-        End Property
 
         Default Public Overloads ReadOnly Property Item(key As String) As ToolBase
             Get
@@ -532,6 +519,57 @@ Namespace Infragistics.Win.UltraWinToolbars
             Next
             Return False
         End Function
+
+        ''' <summary>Walks the tools in order.</summary>
+        Public Shadows Function GetEnumerator() As ToolEnumerator
+            Return New ToolEnumerator(MyBase.GetEnumerator())
+        End Function
+    End Class
+
+    ''' <summary>Walks a tools collection.</summary>
+    Public Class ToolEnumerator
+        Implements IEnumerator(Of ToolBase)
+        Private ReadOnly m_Inner As IEnumerator(Of ToolBase)
+        Friend Sub New(inner As IEnumerator(Of ToolBase))
+            m_Inner = inner
+        End Sub
+        Public ReadOnly Property Current As ToolBase Implements IEnumerator(Of ToolBase).Current
+            Get
+                Return m_Inner.Current
+            End Get
+        End Property
+        Private ReadOnly Property Current1 As Object Implements IEnumerator.Current
+            Get
+                Return m_Inner.Current
+            End Get
+        End Property
+        Public Function MoveNext() As Boolean Implements IEnumerator.MoveNext
+            Return m_Inner.MoveNext()
+        End Function
+        Public Sub Reset() Implements IEnumerator.Reset
+            m_Inner.Reset()
+        End Sub
+        Public Sub Dispose() Implements IDisposable.Dispose
+            m_Inner.Dispose()
+        End Sub
+    End Class
+
+    ''' <summary>Tools by index or key. The manager's own collection holds the tools; the others hold instances of them.</summary>
+    Partial Public Class ToolsCollection
+        Inherits ToolsCollectionBase
+        Private ReadOnly m_Manager As Func(Of UltraToolbarsManager)
+        Friend ReadOnly IsRoot As Boolean
+
+        Friend Sub New(manager As Func(Of UltraToolbarsManager), isRoot As Boolean)
+            m_Manager = manager
+            Me.IsRoot = isRoot
+        End Sub
+
+        Friend ReadOnly Property Manager As UltraToolbarsManager
+            Get
+                Return If(m_Manager Is Nothing, Nothing, m_Manager())
+            End Get
+        End Property
 
         Protected Overrides Sub InsertItem(index As Integer, item As ToolBase)
             If item Is Nothing Then Throw New ArgumentNullException(NameOf(item))

@@ -19,7 +19,7 @@ Partial Public Class LKConfigurationViewModel
     ''' <summary>
     ''' Returns the RequestConsentToShareToPartners Field
     ''' </summary>
-    Public ReadOnly Property RequestConsentToShareToPartners() As Boolean
+    Public ReadOnly Property RequestConsentToShareToPartners() As Boolean Implements ILKConfigurationViewModel.RequestConsentToShareToPartners
         Get
             ' Design mode returns a fixed False so the designer never touches LKConfigurationModel
             ' or the data layer.
@@ -77,7 +77,7 @@ Partial Public Class LKConfigurationViewModel
     ''' <summary>
     ''' Returns the PupilConsent1 Field
     ''' </summary>
-    Public ReadOnly Property PupilConsent1() As Boolean
+    Public ReadOnly Property PupilConsent1() As Boolean Implements ILKConfigurationViewModel.PupilConsent1
         Get
             ' As with the other Boolean settings, design mode and a missing model both give False,
             ' so the consent box appears unticked.
@@ -124,7 +124,7 @@ Partial Public Class LKConfigurationViewModel
     ''' <summary>
     ''' Returns the PupilConsent2 Field
     ''' </summary>
-    Public ReadOnly Property PupilConsent2() As Boolean
+    Public ReadOnly Property PupilConsent2() As Boolean Implements ILKConfigurationViewModel.PupilConsent2
         Get
             If Bootstrapper.IsDesignMode Then Return False
             If LKConfigurationModel Is Nothing Then Return False
@@ -163,7 +163,7 @@ Partial Public Class LKConfigurationViewModel
     ''' <summary>
     ''' Returns the PupilConsent3 Field
     ''' </summary>
-    Public ReadOnly Property PupilConsent3() As Boolean
+    Public ReadOnly Property PupilConsent3() As Boolean Implements ILKConfigurationViewModel.PupilConsent3
         Get
             If Bootstrapper.IsDesignMode Then Return False
             If LKConfigurationModel Is Nothing Then Return False
@@ -202,7 +202,7 @@ Partial Public Class LKConfigurationViewModel
     ''' <summary>
     ''' Returns the PupilConsent4 Field
     ''' </summary>
-    Public ReadOnly Property PupilConsent4() As Boolean
+    Public ReadOnly Property PupilConsent4() As Boolean Implements ILKConfigurationViewModel.PupilConsent4
         Get
             If Bootstrapper.IsDesignMode Then Return False
             If LKConfigurationModel Is Nothing Then Return False
@@ -241,7 +241,7 @@ Partial Public Class LKConfigurationViewModel
     ''' <summary>
     ''' Returns the PupilConsent5 Field
     ''' </summary>
-    Public ReadOnly Property PupilConsent5() As Boolean
+    Public ReadOnly Property PupilConsent5() As Boolean Implements ILKConfigurationViewModel.PupilConsent5
         Get
             If Bootstrapper.IsDesignMode Then Return False
             If LKConfigurationModel Is Nothing Then Return False
@@ -280,7 +280,7 @@ Partial Public Class LKConfigurationViewModel
     ''' <summary>
     ''' Returns the PupilConsent6 Field
     ''' </summary>
-    Public ReadOnly Property PupilConsent6() As Boolean
+    Public ReadOnly Property PupilConsent6() As Boolean Implements ILKConfigurationViewModel.PupilConsent6
         Get
             If Bootstrapper.IsDesignMode Then Return False
             If LKConfigurationModel Is Nothing Then Return False
@@ -319,7 +319,7 @@ Partial Public Class LKConfigurationViewModel
     ''' <summary>
     ''' Returns the UseTeacherTravelAllowance Field
     ''' </summary>
-    Public ReadOnly Property UseTeacherTravelAllowance() As Boolean
+    Public ReadOnly Property UseTeacherTravelAllowance() As Boolean Implements ILKConfigurationViewModel.UseTeacherTravelAllowance
         Get
             ' Allowance switches read False when there is no model, which the caller cannot tell
             ' apart from the allowance being turned off.
@@ -364,7 +364,7 @@ Partial Public Class LKConfigurationViewModel
     ''' <summary>
     ''' Returns the UseTeacherBreakAllowance Field
     ''' </summary>
-    Public ReadOnly Property UseTeacherBreakAllowance() As Boolean
+    Public ReadOnly Property UseTeacherBreakAllowance() As Boolean Implements ILKConfigurationViewModel.UseTeacherBreakAllowance
         Get
             If Bootstrapper.IsDesignMode Then Return False
             If LKConfigurationModel Is Nothing Then Return False
@@ -403,7 +403,7 @@ Partial Public Class LKConfigurationViewModel
     ''' <summary>
     ''' Returns the RequestBookerIsJnrPupil Field
     ''' </summary>
-    Public ReadOnly Property RequestBookerIsJnrPupil() As Boolean
+    Public ReadOnly Property RequestBookerIsJnrPupil() As Boolean Implements ILKConfigurationViewModel.RequestBookerIsJnrPupil
         Get
             ' Returns False in design mode and when the model is missing, the same as an unset
             ' option.
@@ -446,7 +446,7 @@ Partial Public Class LKConfigurationViewModel
     ''' <summary>
     ''' Returns the ShowIncomeOnPayClaim Field
     ''' </summary>
-    Public ReadOnly Property ShowIncomeOnPayClaim() As Boolean
+    Public ReadOnly Property ShowIncomeOnPayClaim() As Boolean Implements ILKConfigurationViewModel.ShowIncomeOnPayClaim
         Get
             ' The model is read on every access with no caching, so a replaced model is reflected
             ' the next time the property is read.
@@ -487,7 +487,7 @@ Partial Public Class LKConfigurationViewModel
     ''' <summary>
     ''' Returns the DDMandateFormLink Field
     ''' </summary>
-    Public ReadOnly Property DDMandateFormLink() As String
+    Public ReadOnly Property DDMandateFormLink() As String Implements ILKConfigurationViewModel.DDMandateFormLink
         Get
             ' In design mode this returns a non-empty placeholder instead of an empty string. The
             ' designer then shows sample text, and the Notspecified rule in
@@ -545,7 +545,7 @@ Partial Public Class LKConfigurationViewModel
     ''' <summary>
     ''' Returns the ApplySiblingDiscountAcrossTuitionInSchools Field
     ''' </summary>
-    Public ReadOnly Property ApplySiblingDiscountAcrossTuitionInSchools() As Boolean
+    Public ReadOnly Property ApplySiblingDiscountAcrossTuitionInSchools() As Boolean Implements ILKConfigurationViewModel.ApplySiblingDiscountAcrossTuitionInSchools
         Get
             ' The two sibling-discount switches are independent. Each reads its own model field
             ' and neither affects the other's value or visibility.
@@ -588,7 +588,7 @@ Partial Public Class LKConfigurationViewModel
     ''' <summary>
     ''' Returns the ApplySiblingDiscountAcrossTuitionInCentres Field
     ''' </summary>
-    Public ReadOnly Property ApplySiblingDiscountAcrossTuitionInCentres() As Boolean
+    Public ReadOnly Property ApplySiblingDiscountAcrossTuitionInCentres() As Boolean Implements ILKConfigurationViewModel.ApplySiblingDiscountAcrossTuitionInCentres
         Get
             If Bootstrapper.IsDesignMode Then Return False
             If LKConfigurationModel Is Nothing Then Return False
@@ -629,7 +629,7 @@ Partial Public Class LKConfigurationViewModel
     ''' <summary>
     ''' Returns the DeliveryQuestionText Field
     ''' </summary>
-    Public ReadOnly Property DeliveryQuestionText() As String
+    Public ReadOnly Property DeliveryQuestionText() As String Implements ILKConfigurationViewModel.DeliveryQuestionText
         Get
             ' This placeholder is non-empty on purpose, to match the visibility test below.
             ' Changing it to "" would hide the field in the designer and whenever the model is
@@ -680,7 +680,7 @@ Partial Public Class LKConfigurationViewModel
     ''' <summary>
     ''' Returns the OrganisationTerm1InvoiceDays Field
     ''' </summary>
-    Public ReadOnly Property OrganisationTerm1InvoiceDays() As Integer
+    Public ReadOnly Property OrganisationTerm1InvoiceDays() As Integer Implements ILKConfigurationViewModel.OrganisationTerm1InvoiceDays
         Get
             ' The fallback is 1 rather than 0, so the field stays visible under Notspecified in
             ' the designer and when no model is loaded. A fallback of 0 would hide it in both
@@ -735,7 +735,7 @@ Partial Public Class LKConfigurationViewModel
     ''' <summary>
     ''' Returns the OrganisationTerm2InvoiceDays Field
     ''' </summary>
-    Public ReadOnly Property OrganisationTerm2InvoiceDays() As Integer
+    Public ReadOnly Property OrganisationTerm2InvoiceDays() As Integer Implements ILKConfigurationViewModel.OrganisationTerm2InvoiceDays
         Get
             ' Every term day count falls back to 1 for the same reason as Term 1: a non-zero
             ' fallback keeps the field visible under Notspecified.
@@ -782,7 +782,7 @@ Partial Public Class LKConfigurationViewModel
     ''' <summary>
     ''' Returns the OrganisationTerm3InvoiceDays Field
     ''' </summary>
-    Public ReadOnly Property OrganisationTerm3InvoiceDays() As Integer
+    Public ReadOnly Property OrganisationTerm3InvoiceDays() As Integer Implements ILKConfigurationViewModel.OrganisationTerm3InvoiceDays
         Get
             If Bootstrapper.IsDesignMode Then Return 1
             If LKConfigurationModel Is Nothing Then Return 1
@@ -827,7 +827,7 @@ Partial Public Class LKConfigurationViewModel
     ''' <summary>
     ''' Returns the OrganisationTerm4InvoiceDays Field
     ''' </summary>
-    Public ReadOnly Property OrganisationTerm4InvoiceDays() As Integer
+    Public ReadOnly Property OrganisationTerm4InvoiceDays() As Integer Implements ILKConfigurationViewModel.OrganisationTerm4InvoiceDays
         Get
             If Bootstrapper.IsDesignMode Then Return 1
             If LKConfigurationModel Is Nothing Then Return 1
@@ -872,7 +872,7 @@ Partial Public Class LKConfigurationViewModel
     ''' <summary>
     ''' Returns the OrganisationTerm5InvoiceDays Field
     ''' </summary>
-    Public ReadOnly Property OrganisationTerm5InvoiceDays() As Integer
+    Public ReadOnly Property OrganisationTerm5InvoiceDays() As Integer Implements ILKConfigurationViewModel.OrganisationTerm5InvoiceDays
         Get
             If Bootstrapper.IsDesignMode Then Return 1
             If LKConfigurationModel Is Nothing Then Return 1
@@ -917,7 +917,7 @@ Partial Public Class LKConfigurationViewModel
     ''' <summary>
     ''' Returns the OrganisationTerm6InvoiceDays Field
     ''' </summary>
-    Public ReadOnly Property OrganisationTerm6InvoiceDays() As Integer
+    Public ReadOnly Property OrganisationTerm6InvoiceDays() As Integer Implements ILKConfigurationViewModel.OrganisationTerm6InvoiceDays
         Get
             If Bootstrapper.IsDesignMode Then Return 1
             If LKConfigurationModel Is Nothing Then Return 1
@@ -962,7 +962,7 @@ Partial Public Class LKConfigurationViewModel
     ''' <summary>
     ''' Returns the NoOfTerms Field
     ''' </summary>
-    Public ReadOnly Property NoOfTerms() As Integer
+    Public ReadOnly Property NoOfTerms() As Integer Implements ILKConfigurationViewModel.NoOfTerms
         Get
             ' The fallback of 1 keeps NoOfTerms positive and visible in the designer and before
             ' the model loads. Anything dividing by or looping over it sees 1 rather than 0 in
@@ -1013,7 +1013,7 @@ Partial Public Class LKConfigurationViewModel
     ''' <summary>
     ''' Returns the AutoReAllocateOverPayments Field
     ''' </summary>
-    Public ReadOnly Property AutoReAllocateOverPayments() As Boolean
+    Public ReadOnly Property AutoReAllocateOverPayments() As Boolean Implements ILKConfigurationViewModel.AutoReAllocateOverPayments
         Get
             ' Returns False in design mode and when no model is present, so automatic reallocation
             ' appears off until real data is loaded.
@@ -1056,7 +1056,7 @@ Partial Public Class LKConfigurationViewModel
     ''' <summary>
     ''' Returns the UseSchoolYear Field
     ''' </summary>
-    Public ReadOnly Property UseSchoolYear() As Boolean
+    Public ReadOnly Property UseSchoolYear() As Boolean Implements ILKConfigurationViewModel.UseSchoolYear
         Get
             ' UseSchoolYear reads False before the model loads, the same as when the option is
             ' switched off.
@@ -1097,7 +1097,7 @@ Partial Public Class LKConfigurationViewModel
     ''' <summary>
     ''' Returns the AllowTeachersToAddRemoveStock Field
     ''' </summary>
-    Public ReadOnly Property AllowTeachersToAddRemoveStock() As Boolean
+    Public ReadOnly Property AllowTeachersToAddRemoveStock() As Boolean Implements ILKConfigurationViewModel.AllowTeachersToAddRemoveStock
         Get
             ' Stock permission reads False without a model, so the permission appears withheld
             ' rather than granted by default.
@@ -1140,7 +1140,7 @@ Partial Public Class LKConfigurationViewModel
     ''' <summary>
     ''' Returns the SendEmailOnInvRecalc Field
     ''' </summary>
-    Public ReadOnly Property SendEmailOnInvRecalc() As Boolean
+    Public ReadOnly Property SendEmailOnInvRecalc() As Boolean Implements ILKConfigurationViewModel.SendEmailOnInvRecalc
         Get
             ' The e-mail switches default to False in the designer and without a model.
             If Bootstrapper.IsDesignMode Then Return False
@@ -1182,7 +1182,7 @@ Partial Public Class LKConfigurationViewModel
     ''' <summary>
     ''' Returns the SendScheduledPaymentEmail Field
     ''' </summary>
-    Public ReadOnly Property SendScheduledPaymentEmail() As Boolean
+    Public ReadOnly Property SendScheduledPaymentEmail() As Boolean Implements ILKConfigurationViewModel.SendScheduledPaymentEmail
         Get
             ' Returns False in design mode and when the model is absent, so scheduled payment
             ' e-mails appear disabled until the model loads.
