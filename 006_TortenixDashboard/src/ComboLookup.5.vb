@@ -14,7 +14,7 @@ Partial Public Class ComboLookup
     ''' <summary>
     ''' IncludeNone is passed to the business lookup. IncludeArchive comes from the base class.
     ''' </summary>
-    Public Shared Sub LookupLeaveReason(ByVal cbx As UltraDropDownBase, ByVal IncludeNone As Boolean)
+    Public Shared Sub LookupLeaveReason(ByVal cbx As UltraDropDownBase, Optional ByVal IncludeNone As Boolean = False)
         AddValidation(cbx)
         Dim _BR As New BindingList(Of dtoLeaveReasonLookup)
         ' The list is read inside the Using block, so the business object is disposed as soon as

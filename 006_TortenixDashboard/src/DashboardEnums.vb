@@ -56,3 +56,48 @@ Public Enum ProvisionStatusType As Byte
     ProvisionStatusContractSent = 4
     ProvisionStatusConfirmed = 6
 End Enum
+
+''' <summary>
+''' A teacher's contract basis (tblTeacher.ContractBasis), as TortenixPayDetails offers it: 0 paid
+''' by claims at a casual rate, 1 a contract, 2 a sub-contract.
+''' </summary>
+Public Enum ContractBasisEnum As Short
+    CasualRate = 0
+End Enum
+
+''' <summary>
+''' How users sign in (tblConfiguration.LoginMethod), as frmUser reads it: 0 by their Windows
+''' (domain) login, 1 by their e-mail address and password, 2 both, the domain login when the
+''' machine is in the configured domain and the e-mail login otherwise. The user list names the
+''' same three by the columns it shows.
+''' </summary>
+Public Enum UserLoginMethod As Byte
+    Domain = 0
+    Login = 1
+    DomainWithVerification = 2
+    LoginViaTORTENIXLoginToken = Domain
+    LoginViaEmailPassword = Login
+    LoginViaPasswordOnly = DomainWithVerification
+End Enum
+
+''' <summary>
+''' A user field's data type (tblUserField.DataType), as the record card reads its values: each
+''' type has its own editor and its own user data table.
+''' </summary>
+Public Enum ntypeUserDataTypes As Byte
+    eTextString = 0
+    eSmallDateTime = 1
+    eInteger = 2
+    eMoney = 3
+    eBit = 4
+    ePercent = 5
+    eList = 6
+End Enum
+
+''' <summary>
+''' The bits of a user's access rights to a function (User.AccessRights gives 7 for all): 1 to
+''' view it, as frmTeacher's SetUserAccess reads it.
+''' </summary>
+Public Enum UserAccess As Integer
+    CanView = 1
+End Enum

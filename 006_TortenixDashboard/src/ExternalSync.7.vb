@@ -43,7 +43,7 @@ Partial Public Class ExternalSync
 			UpnData = oUserData.GetUserData("PupilPayerIndividual", dtoInvoice.dtoDebtor.Debtor)
 		End Using
 		' First throws if the debtor has no integer user data named by TAOGuid.
-		Dim UpnDatas = UpnData.tblUserDataInts.Where(Function(m As tblUserDataInt) m.Name = TAOGuid).Select(Function(m As tblUserDataInt) New String(m.UserData.ToString())).First
+		Dim UpnDatas = UpnData.tblUserDataInts.Where(Function(m As tblUserDataInt) m.UserField = TAOGuid).Select(Function(m As tblUserDataInt) New String(m.UserData.ToString())).First
 		line.Append(New String(UpnDatas.ToString()).PadRight(10))
 		' Negative (credit) invoices use Z31 here and Z07 further on; positive ones use Z01 and a
 		' blank field.
@@ -297,8 +297,8 @@ Partial Public Class ExternalSync
 						' which tolerates Nothing.
 						Dim EventsForPupil As List(Of tblEventSchedule) = oEvent.GetEventsForPupil(dtoInvoiceLine.dtoPupil.PupilId)
 
-						Dim EventDelegate As tblEventDelegate = EventsForPupil.SelectMany(Function(o) (o.tblEventDelegates)).Where(Function(o) (dtoInvoiceLine.SourceId = o.Id)).FirstOrDefault
-						Dim Event1 As tblEventSchedule = EventsForPupil.Where(Function(o) o.ID = EventDelegate.EventScheduleID).FirstOrDefault
+						Dim EventDelegate As tblEventDelegate = EventsForPupil.SelectMany(Function(o) (o.tblEventDelegates)).Where(Function(o) (dtoInvoiceLine.SourceId = o.EventDelegate)).FirstOrDefault
+						Dim Event1 As tblEventSchedule = EventsForPupil.Where(Function(o) o.EventSchedule = EventDelegate.EventSchedule).FirstOrDefault
 						ActivityDsc = Event1.EventTitle
 						If cSchoolRunDsc = "" Then
 							Dim Venue As dtoCentreLookup = GetCentre(Event1.VenueID)

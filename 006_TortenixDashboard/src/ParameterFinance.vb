@@ -28,6 +28,17 @@ Public Class ParameterFinance
         Client.UpdateParameterFinance(ConnectionKey, UpdateContext, tblParameterFinance)
     End Sub
 
+    ''' <summary>
+    ''' Saves the customer's finance parameters; the cached row is dropped, so the next read
+    ''' fetches what was saved.
+    ''' </summary>
+    Public Shared Sub UpdateParameterFinance(ByVal ConnectionKey As ConnectionContext, ByVal UpdateContext As Tortenix.DataObject.UpdateContext, ByVal tblParameterFinance As Tortenix.DataObject.Models.tblParameterFinance)
+        Using oActor As New ParameterFinance(ConnectionKey)
+            oActor.UpdateParameterFinance(UpdateContext, tblParameterFinance)
+        End Using
+        Refresh(ConnectionKey)
+    End Sub
+
     Public Function GetParameterFinanceNoCaching() As Tortenix.DataObject.Models.tblParameterFinance
         Return Client.GetParameterFinanceNoCaching(ConnectionKey)
     End Function

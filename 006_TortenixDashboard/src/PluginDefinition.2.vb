@@ -63,7 +63,7 @@ Partial Public Class PluginDefinition
                 dgList.DataSource = cboRecordList.DataSource
                 ' Only the Rapt product labels area records "Ward". Every other product, including
                 ' any added later, falls through to "Area".
-                Select Case Product.ProductID
+                Select Case Common.Product.ProductID
                     Case TortenixProductID.Rapt
                         MenuDockingManager.Tools("NewItem").SharedProps.Caption = "New Ward"
                     Case Else
@@ -499,7 +499,7 @@ Partial Public Class PluginDefinition
                 ComboLookup.LookupDepartment(cboRecordList)
                 dgList.DataSource = cboRecordList.DataSource
                 ' This mirrors "Area": only Rapt labels department records "Borough".
-                Select Case Product.ProductID
+                Select Case Common.Product.ProductID
                     Case TortenixProductID.Rapt
                         MenuDockingManager.Tools("NewItem").SharedProps.Caption = "New Borough"
                     Case Else

@@ -38,7 +38,7 @@ Partial Public Class PluginDefinition
                     ' the user columns exactly as bound, and the function still reports
                     ' success.
                     Select Case curConfiguration.LoginMethod
-                        Case CoreV4.COMSLoginMode.LoginViaTORTENIXLoginToken
+                        Case UserLoginMethod.LoginViaTORTENIXLoginToken
                             ' Token mode finds the other columns by name, but it hides the
                             ' first column by position only. A change in the bound column
                             ' order therefore changes which column is hidden here.
@@ -53,7 +53,7 @@ Partial Public Class PluginDefinition
                             dgList.DisplayLayout.Bands(0).Columns("LastName").Header.Caption = "Last Name"
                             dgList.DisplayLayout.Bands(0).Columns("LastName").Width = 200
                             dgList.DisplayLayout.Bands(0).Columns("Archive").Hidden = True
-                        Case CoreV4.COMSLoginMode.LoginViaEmailPassword
+                        Case UserLoginMethod.LoginViaEmailPassword
                             dgList.DisplayLayout.Bands(0).Columns(0).Hidden = True
                             ' The email/password and password-only layouts find columns 1 to 6
                             ' purely by position. They depend on the order in which the user
@@ -77,7 +77,7 @@ Partial Public Class PluginDefinition
                             ' Archive is found by name in every mode, so it stays hidden even
                             ' if the positional columns above shift.
                             dgList.DisplayLayout.Bands(0).Columns("Archive").Hidden = True
-                        Case CoreV4.COMSLoginMode.LoginViaPasswordOnly
+                        Case UserLoginMethod.LoginViaPasswordOnly
                             dgList.DisplayLayout.Bands(0).Columns(0).Hidden = True
                             dgList.DisplayLayout.Bands(0).Columns(1).Hidden = False
                             dgList.DisplayLayout.Bands(0).Columns(1).Width = 150

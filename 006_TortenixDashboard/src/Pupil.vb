@@ -67,7 +67,7 @@ Public Class Pupil
         Return Client.GetPupilList(ConnectionKey, DebtorID)
     End Function
 
-    Public Function GetPupilNameLookup(Debtor As Guid) As List(Of dtoPupilNameLookup)
+    Public Function PupilNameLookup(Debtor As Guid) As List(Of dtoPupilNameLookup)
         Return Client.GetPupilNameLookup(ConnectionKey, Debtor)
     End Function
 

@@ -47,4 +47,53 @@ Public Class Resource
         Return ""
     End Function
 
+    ''' <summary>
+    ''' Brings a hire's billing up to date before it is saved. Each requirement whose resource has
+    ''' been provided is billed for each period of the billing type that the hire runs in, as the
+    ''' hire import bills them: a period is billed when the resource was provided inside it or
+    ''' before it starts, and, once every resource is returned, when it starts no later than the
+    ''' last return. A missing period is added (status "R", to be calculated, with the first
+    ''' funding); each period not yet invoiced takes the remission given (Nothing for none).
+    ''' </summary>
+    Public Sub CheckHireDetail(ByVal tblResourceHireLoan As tblResourceHireLoan, ByVal BillingType As Guid, ByVal Remission As Object)
+        Dim RemissionID As Guid? = If(Remission Is Nothing OrElse TypeOf Remission Is DBNull, CType(Nothing, Guid?), CType(Remission, Guid))
+
+        Dim tblBillingType As tblBillingType
+        Using DALBillingType As New BillingType(ConnectionKey)
+            tblBillingType = DALBillingType.GetBillingType(BillingType)
+        End Using
+        Dim FundingID As Guid? = Nothing
+
+        For Each tblRequirement In tblResourceHireLoan.tblResourceHireLoanRequirements.Where(Function(O) O.ChangeTracker.State <> ObjectState.Deleted)
+            Dim Assignments = tblRequirement.tblResourceHireLoanAssignments.Where(Function(O) O.ChangeTracker.State <> ObjectState.Deleted AndAlso O.DateProvided.HasValue).ToList
+            If Assignments.Count = 0 Then Continue For
+
+            Dim DateProvided As Date = Assignments.Min(Function(O) O.DateProvided.Value)
+            Dim DateReturned As Date? = Nothing
+            If Assignments.All(Function(O) O.DateReturned.HasValue) Then DateReturned = Assignments.Max(Function(O) O.DateReturned.Value)
+
+            For Each tblBillingPeriod In tblBillingType.tblBillingPeriods.OrderBy(Function(O) O.FromDate)
+                If Not ((tblBillingPeriod.FromDate < DateProvided AndAlso tblBillingPeriod.ToDate > DateProvided) OrElse tblBillingPeriod.FromDate > DateProvided) Then Continue For
+                If DateReturned.HasValue AndAlso tblBillingPeriod.FromDate > DateReturned.Value Then Continue For
+                Dim PeriodID As Guid = tblBillingPeriod.BillingPeriod
+                If tblRequirement.tblResourceHireLoanBillingPeriods.Any(Function(O) O.BillingPeriod = PeriodID AndAlso O.ChangeTracker.State <> ObjectState.Deleted) Then Continue For
+
+                If Not FundingID.HasValue Then
+                    Using DALFunding As New Funding(ConnectionKey)
+                        FundingID = DALFunding.FundingLookup(False)(0).ID.Value
+                    End Using
+                End If
+                Dim tblHireBillingPeriod As New tblResourceHireLoanBillingPeriod
+                tblHireBillingPeriod.BillingPeriod = PeriodID
+                tblHireBillingPeriod.Funding = FundingID.Value
+                tblHireBillingPeriod.Status = "R"
+                tblRequirement.tblResourceHireLoanBillingPeriods.Add(tblHireBillingPeriod)
+            Next
+
+            For Each tblHireBillingPeriod In tblRequirement.tblResourceHireLoanBillingPeriods.Where(Function(O) O.ChangeTracker.State <> ObjectState.Deleted AndAlso O.Status = "R")
+                tblHireBillingPeriod.Remission = RemissionID
+            Next
+        Next
+    End Sub
+
 End Class

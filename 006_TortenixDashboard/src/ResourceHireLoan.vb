@@ -32,7 +32,7 @@ Public Class ResourceHireLoan
         Return Client.GetResourceHireLoanByRequirement(ConnectionKey, ResourceHireLoanRequirement)
     End Function
 
-    Public Function GetResourceHireLoans(ByVal ContactID As Guid, ByVal HireType As String) As List(Of DataObject.Models.tblResourceHireLoan)
+    Public Function GetResourceHireLoans(ByVal HireType As String, ByVal ContactID As Guid) As List(Of DataObject.Models.tblResourceHireLoan)
         Return Client.GetResourceHireLoans(ConnectionKey, ContactID, HireType)
     End Function
 
@@ -74,6 +74,14 @@ Public Class ResourceHireLoan
 
     Public Function GetResourceHireLoanSummaryByContact(ByVal ContactID As Guid, ByVal IncludeCurrentHires As Boolean, ByVal IncludeFinishedHires As Boolean) As List(Of dtoResourceHireLoan)
         Return Client.GetResourceHireLoanSummaryByContact(ConnectionKey, ContactID, IncludeCurrentHires, IncludeFinishedHires)
+    End Function
+
+    ''' <summary>
+    ''' Whether the pupil holds an instrument on hire on the date: a current hire whose agreement
+    ''' has not ended before it (the hires frmAllocatePupilResourceHire offers).
+    ''' </summary>
+    Public Function PupilHasInstrument(ByVal PupilID As Guid, ByVal AsAtDate As Date) As Boolean
+        Return GetResourceHireLoanSummaryByContact(PupilID, True, False).Any(Function(O) O.IsHire AndAlso (Not O.DateHireAgreementEnds.HasValue OrElse O.DateHireAgreementEnds.Value >= AsAtDate))
     End Function
 
     Public Function GetResourceHireLoanRequirement(ByVal ResourceHireLoanRequirement As System.Guid) As DataObject.dtoResourceHireLoanRequirement

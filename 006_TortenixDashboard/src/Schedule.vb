@@ -7,7 +7,7 @@ Imports Tortenix.Manager.DataObject
 ''' <summary>
 ''' Client for the schedule service; every call passes this instance's ConnectionKey.
 ''' </summary>
-Public Class Schedule
+Partial Public Class Schedule
     Inherits DashboardWCFClientBase(Of Tortenix.IDataAccess.ISchedule)
 
     ''' <summary>

@@ -225,7 +225,7 @@ Public Class Teacher
             ' Each activity needs FromAssessment or ToAssessment set. A single activity with
             ' neither fails validation.
             For Each entry As tblTeacherActivity In tblTeacher.tblTeacherActivities
-                If entry.FromAssessment = True Or entry.ToAssessment = True Then
+                If entry.FromAssessment.HasValue Or entry.ToAssessment.HasValue Then
 
                 Else
                     NoFromTo = True

@@ -17,7 +17,7 @@ Imports Newtonsoft.Json
 ''' m_tblContactActivityList, which Display loads and UpdateContactActivity saves. The host must
 ''' call BuildRibbon and route ribbon clicks through RibbonToolClick.
 ''' </summary>
-Public Class TortenixContactActivity
+Partial Public Class TortenixContactActivity
 
 #Region " Windows Form Designer generated code "
 

@@ -39,7 +39,7 @@ Public Class TortenixContactDocument
         ' The data access object is disposed as soon as the list is read; the returned records are
         ' kept in m_tblContactDocuments and are the backing store that later attach and remove
         ' operations work on.
-        Using MyDA As New Linq.SqlServer.ContactDocument(CoreV4.Common.ConnectionKey)
+        Using MyDA As New Tortenix.Dashboard.ContactDocument(CoreV4.Common.ConnectionKey)
             m_tblContactDocuments = MyDA.GetContactDocumentList(ContactID)
         End Using
 

@@ -43,11 +43,11 @@ Public Class TortenixProspectus
             tbProspectus.Tools("RemoveProspectusItem").SharedProps.Enabled = True
         End If
 
-        LookupActivity(cbxActivity)
-        LookupActivityRate(cbxActivityRate, "P", True)
-        LookupBillingType(cbxBillingType)
-        LookupProvisionType(Me.cbxProvisionType)
-        LookupTeacher(cbxTeacher, True)
+        ComboLookup.LookupActivity(cbxActivity)
+        ComboLookup.LookupActivityRate(cbxActivityRate, "P", True)
+        ComboLookup.LookupBillingType(cbxBillingType)
+        ComboLookup.LookupProvisionType(Me.cbxProvisionType)
+        ComboLookup.LookupTeacher(cbxTeacher, True)
 
         ListOfProspectus = m_ListOfProspectus
         bsProspectus.DataSource = ListOfProspectus

@@ -15,10 +15,10 @@ Public Class TortenixPupilSubscription
     End Sub
 
     Public Sub Display(ByVal PupilID As Guid, ByVal dShowPopupMenu As System.Delegate)
-        CoreV4.ComboLookup.LookupActivityRate(cbxCharge, "S", False)
+        ComboLookup.LookupActivityRate(cbxCharge, "S", False)
         ' cbxSubscription edits the SubscriptionId column, so this lookup supplies what that
         ' column displays.
-        CoreV4.ComboLookup.LookupSubscription(cbxSubscription)
+        ComboLookup.LookupSubscription(cbxSubscription)
         m_PupilID = PupilID
         m_dShowPopupMenu = dShowPopupMenu
         Using _subscription As New Subscription(Common.ConnectionKey)

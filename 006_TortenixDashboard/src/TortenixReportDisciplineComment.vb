@@ -130,6 +130,6 @@ Public Class TortenixReportDisciplineComment
         ' row initialisation fails. The lookup list is loaded once in the constructor, so comments
         ' added later are found only if already in that list.
         e.Row.Cells("ReportCommentCategoryDsc").Value = m_dtoReportCommentLookupList.Single(Function(O) O.ID = tblReportDisciplineComment.ReportComment).CategoryDsc
-        e.Row.Cells("ReportCommentText").Value = m_dtoReportCommentLookupList.Single(Function(O) O.ID = tblReportDisciplineComment.ReportComment).CommentText
+        e.Row.Cells("ReportCommentText").Value = m_dtoReportCommentLookupList.Single(Function(O) O.ID = tblReportDisciplineComment.ReportComment).RecordDsc
     End Sub
 End Class

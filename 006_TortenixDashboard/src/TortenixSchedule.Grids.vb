@@ -78,6 +78,8 @@ Partial Public Class TortenixSchedule
 
         ' The diary's own view commands.
         If TortenixDiary1.ProcessCommand(ToolKey) Then Return True
+        ' The diary list's make-up lesson commands.
+        If TortenixScheduleDiary1.ProcessCommand(ToolKey) Then Return True
 
         Select Case ToolKey
             Case "Schedule_Activities"
@@ -366,6 +368,13 @@ Partial Public Class TortenixSchedule
         bsSchedule.DataSource = tblProvision.tblSchedules
         TortenixSchedulePupils1.SelectedProvision = tblProvision
         RefreshScheduleHeight()
+    End Sub
+
+    ''' <summary>
+    ''' The diary list shows the sessions of the active schedule.
+    ''' </summary>
+    Private Sub dgSchedule_AfterRowActivate(ByVal sender As Object, ByVal e As EventArgs) Handles dgSchedule.AfterRowActivate
+        TortenixScheduleDiary1.SelectedSchedule = If(dgSchedule.ActiveRow Is Nothing, Nothing, TryCast(dgSchedule.ActiveRow.ListObject, tblSchedule))
     End Sub
 
     Private Sub dgSchedule_AddCellUpdateHandlers()

@@ -908,7 +908,7 @@ Public Class TortenixUpdate
         If updatesRequired.Count <> 0 Then
             'if this is an internal support licence type - let them proceed.
             Dim customer As New Customer()
-            Dim customerDto As dtoCustomer = customer.LoadCustomer(ConnectorSharedData.curConnection.TortenixCustomerNo, ConnectorSharedData.curConnection.TortenixPassword)
+            Dim customerDto As CurrentCustomer = customer.LoadCustomer(ConnectorSharedData.curConnection.TortenixCustomerNo, ConnectorSharedData.curConnection.TortenixPassword)
             If customerDto.VersionNo = 4 Then
                 hasStandardCustomer = True
             End If

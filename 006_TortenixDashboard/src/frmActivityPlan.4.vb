@@ -165,11 +165,11 @@ Partial Public Class frmActivityPlan
         ' Get Provision period
         '----------------------------------------------------
         For Each Prov As tblProvision In m_tblActivityPlan.tblProvisions
-            ' A period matches only if its AcademicYear equals the calendar year of the provision
+            ' A period matches only if its PeriodYear equals the calendar year of the provision
             ' start and its range contains that start, both ends inclusive. A start of 15 February
-            ' 2024 needs a period with AcademicYear 2024 covering that day. SingleOrDefault throws
+            ' 2024 needs a period with PeriodYear 2024 covering that day. SingleOrDefault throws
             ' if more than one period matches.
-            Dim ProvisionPeriod = m_tblProvisionType.tblProvisionPeriods.SingleOrDefault(Function(itm) itm.AcademicYear = Prov.StartDate.Year And itm.StartDate <= Prov.StartDate And Prov.StartDate <= itm.EndDate)
+            Dim ProvisionPeriod = m_tblProvisionType.tblProvisionPeriods.SingleOrDefault(Function(itm) itm.PeriodYear = Prov.StartDate.Year And itm.FromDate <= Prov.StartDate And Prov.StartDate <= itm.ToDate)
             If ProvisionPeriod Is Nothing Then
                 CoreFunctions.ShowErrorMessage($"The Provision:{Prov.ProvisionDsc} does not occur in a defined provision period. Please alter the provision start date.", "Activity Plan")
                 Return False

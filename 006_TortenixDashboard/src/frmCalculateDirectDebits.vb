@@ -16,7 +16,7 @@ Public Class frmCalculateDirectDebits
         m_FunctionKey = "Calculate direct debits"
 
         '////////// Load up display objects
-        Dim TheParameterFinance As tblParameterFinance = Tortenix.DataObject.ParameterFinance.tblParameterFinance(Common.ConnectionKey)
+        Dim TheParameterFinance As tblParameterFinance = Tortenix.Dashboard.ParameterFinance.tblParameterFinance(Common.ConnectionKey)
         Me.TortenixBillingType1.Display()
 
         '//////// Sets a default value for Billing Type (this should be set as a parameter default setting).
@@ -55,7 +55,7 @@ Public Class frmCalculateDirectDebits
 
         '/////// Tortenix Lookups
         '/////// Pick up the tortenix lookups (direct debit stuff) that we need/want to process
-        Dim parameterFinance As tblParameterFinance = Tortenix.DataObject.ParameterFinance.tblParameterFinance(Common.ConnectionKey)
+        Dim parameterFinance As tblParameterFinance = Tortenix.Dashboard.ParameterFinance.tblParameterFinance(Common.ConnectionKey)
 
         '/////// Based on monthly schedule period
 

@@ -25,7 +25,7 @@ Public Class frmCalculateSchoolBilling
 
         ' Without resources, hire billing is unticked and the whole Include group is hidden, which
         ' leaves tuition ticked from its designer default.
-        If Tortenix.CoreV4.ParameterEducation.tblParameterEducation(Tortenix.CoreV4.Common.ConnectionKey).UseResources = False Then
+        If Tortenix.Dashboard.ParameterEducation.tblParameterEducation(Tortenix.CoreV4.Common.ConnectionKey).UseResources = False Then
             Me.chkInstrumentHire.Checked = False
             gbxInclude.Visible = False
         End If

@@ -43,6 +43,7 @@ Partial Friend Class frmConsole
         NotRunning = 0
         Running = 1
         StopRequested = 2
+        Stopped = NotRunning
     End Enum
 
 

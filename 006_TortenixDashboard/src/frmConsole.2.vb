@@ -43,13 +43,15 @@ Partial Friend Class frmConsole
         Me.cboRecordList.MaxDropDownItems = 12 : Me.cboRecordList.DropDownWidth = Me.cboRecordList.Width * 1.75
 
         ' Set global database settings to default to local databases
-        Zendevio.DataProxy.ZendevioBaseProxy.SetWebAccessDefaults(False)
-        Zendevio.DataProxy.ZendevioProxyHelper.DataMgrInstance = Tortenix.Core.DataEnums.DataMgrInstanceEnum.ThisSolutionInstance
+        ' The Zendevio proxies take their web client from a factory; they share one client.
+        Dim ZendevioHttpClient As New System.Net.Http.HttpClient()
+        Global.Zendevio.DataProxy.ZendevioBaseProxy.SetWebAccessDefaults(Function() System.Threading.Tasks.Task.FromResult(ZendevioHttpClient), False)
+        Global.Zendevio.DataProxy.ZendevioProxyHelper.DataMgrInstance = Tortenix.Xperios.Core.DataEnums.DataMgrInstanceEnum.ThisSolutionInstance
 
         ' The Tortenix proxies are given the same local defaults as the Zendevio ones, so both
         ' families use this solution's instance.
         Tortenix.DataProxy.TortenixBaseProxy.SetWebAccessDefaults(False)
-        Tortenix.DataProxy.ProxyHelper.DataMgrInstance = Tortenix.Core.DataEnums.DataMgrInstanceEnum.ThisSolutionInstance
+        Tortenix.DataProxy.ProxyHelper.DataMgrInstance = Tortenix.Xperios.Core.DataEnums.DataMgrInstanceEnum.ThisSolutionInstance
 
     End Sub
 

@@ -270,7 +270,7 @@ Partial Class frmConsole
                         cpuCounter.Dispose()
                         StatusBar.Panels(5).Text = ""
                     Else
-                        cpuCounter = New Diagnostics.PerformanceCounter()
+                        cpuCounter = New System.Diagnostics.PerformanceCounter()
 
                         cpuCounter.CategoryName = "Processor"
                         cpuCounter.CounterName = "% Processor Time"

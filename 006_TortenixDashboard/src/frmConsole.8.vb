@@ -392,6 +392,13 @@ Partial Friend Class frmConsole
 
     End Sub
 
+    ''' <summary>
+    ''' Shows the background worker's diagnostics in the status bar's diagnostics panel.
+    ''' </summary>
+    Private Sub DisplayDiagnostics(ByVal body As String)
+        StatusBar.Panels(5).Text = body
+    End Sub
+
     Private Sub bwUpdate_ProgressChanged(sender As Object, e As System.ComponentModel.ProgressChangedEventArgs) Handles bwUpdate.ProgressChanged
         Dim tgd As NotifyData = CType(e.UserState, NotifyData)
         Select Case tgd.NotifyDataType
@@ -409,7 +416,7 @@ Partial Friend Class frmConsole
                 ' Memory is shown in KB, so a WorkingSet64 of 52428800 bytes shows as 51200K. A
                 ' fresh PerformanceCounter returns 0 on its first NextValue.
                 Dim body As String = "cpu=" & cpuCounter.NextValue & "%  - WorkingSet64 = " & System.Diagnostics.Process.GetCurrentProcess.WorkingSet64 / 1024 & "K - PeekWorkingSet64 = " & System.Diagnostics.Process.GetCurrentProcess.PeakWorkingSet64 / 1024 & "K"
-                Invoke(Sub() Console.DisplayDiagnostics(body))
+                Invoke(Sub() DisplayDiagnostics(body))
 
             Case NotifyData.NotifyDataTypeEnum.IPPhoneManagerError
                 TortenixUpdateInstance.NotifyBalloon(tgd)
@@ -584,7 +591,7 @@ Partial Friend Class frmConsole
         If curConfiguration.SharedLocation <> "" Then
             LocationString = curConfiguration.SharedLocation & "\" & DefinitionType & "\"
         Else
-            LocationString = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\Tortenix\" & Product.Key & "\" & DefinitionType & "\"
+            LocationString = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\Tortenix\" & Common.Product.Key & "\" & DefinitionType & "\"
         End If
 
         Dim RootDirectory As New IO.DirectoryInfo(LocationString)

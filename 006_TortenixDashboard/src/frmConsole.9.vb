@@ -245,7 +245,7 @@ Partial Friend Class frmConsole
                 While bContinue = True
                     lnpLoopCounter += 1
                     Select Case Common.curConfiguration.LoginMethod
-                        Case Tortenix.DataObject.UserLoginMethod.Domain
+                        Case UserLoginMethod.Domain
                             Common.isDomainLogin = True
                             If DebugUserName = "" Then
                                 strPrimaryKey = System.Environment.UserName
@@ -253,7 +253,7 @@ Partial Friend Class frmConsole
                                 strPrimaryKey = DebugUserName
                             End If
 
-                        Case Tortenix.DataObject.UserLoginMethod.Login
+                        Case UserLoginMethod.Login
                             Common.isDomainLogin = False
                             Dim LoginWE As winUserLogin = New winUserLogin
                             Try
@@ -268,7 +268,7 @@ Partial Friend Class frmConsole
                                     Return False
                             End Select
 
-                        Case Tortenix.DataObject.UserLoginMethod.DomainWithVerification
+                        Case UserLoginMethod.DomainWithVerification
                             Dim userIdentity As System.Security.Principal.WindowsIdentity
                             userIdentity = System.Security.Principal.WindowsIdentity.GetCurrent
                             If Environment.UserDomainName = "" OrElse Environment.UserDomainName <> Common.curConfiguration.DomainName Then

@@ -49,7 +49,7 @@ Public Class frmContactSearch
         m_FunctionKey = "Search"
     End Sub
 
-    Private PayerFrm As New frmCRMContact(ContactCategoryEnum.Individual)
+    Private PayerFrm As New frmCRMContact(ContactCategoryEnum.Contact)
     Private Delegate Sub dPayerChangeComplete(ByVal tblDebtor As DataObject.Models.tblDebtor)
 
 

@@ -532,7 +532,7 @@ Public Class frmEnterManualInvoices
     Private Sub frmEnterManualInvoices_Load(sender As Object, e As EventArgs) Handles Me.Load
         Using da As New ParameterEducation(Tortenix.CoreV4.Common.ConnectionKey)
 
-            If Not da.tblParameterEducation.UseDepartment Then
+            If Not da.tblParameterEducation(Tortenix.CoreV4.Common.ConnectionKey).UseDepartment Then
                 ' When departments are not in use, the first department is preselected, so new
                 ' lines get it as their default. This needs at least one department row.
                 cbxDepartment.SelectedRow = cbxDepartment.Rows(0)

@@ -95,7 +95,7 @@ Public Class frmEthnicGroup
                     End If
 
                     lEth.ID = tblEthnicGroup.EthnicGroup
-                    lEth.EthnicGroupDsc = tblEthnicGroup.EthnicGroupDsc
+                    lEth.RecordDsc = tblEthnicGroup.EthnicGroupDsc
 
                     LKbm.Position += 1
                     LKbm.Position -= 1

@@ -112,10 +112,10 @@ Public Class frmEventDelegate
     Public Overrides Function UpdateOK() As Boolean
         ' The pupil is checked before the debtor, so the user sees one message at a time.
         If m_PupilId = Guid.Empty Then
-            CoreFunctions.ShowErrorMessage("Please select the pupil", "Event Delegate")
+            CoreV4.CoreFunctions.ShowErrorMessage("Please select the pupil", "Event Delegate")
             Return False
         ElseIf m_Debtor.GetValueOrDefault() = Guid.Empty Then
-            CoreFunctions.ShowErrorMessage("Please select the debtor", "Event Delegate")
+            CoreV4.CoreFunctions.ShowErrorMessage("Please select the debtor", "Event Delegate")
             Return False
         Else
             m_tblEventDelegate.ContactID = m_PupilId

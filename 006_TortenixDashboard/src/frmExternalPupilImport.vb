@@ -98,7 +98,7 @@ Public Class frmExternalPupilImport
                                 ' Descriptions are matched ignoring case and surrounding spaces.
                                 ' An unknown value falls back to the first lookup entry rather
                                 ' than failing. Other Guid columns are left unset.
-                                Dim Value = EthnicGroupList.Where(Function(O) O.EthnicGroupDsc.Trim.ToLower = PupilValue.ToLower).FirstOrDefault
+                                Dim Value = EthnicGroupList.Where(Function(O) O.RecordDsc.Trim.ToLower = PupilValue.ToLower).FirstOrDefault
                                 Dim CBoxValue As Guid? = Nothing
                                 If Value Is Nothing Then
                                     CBoxValue = EthnicGroupList.FirstOrDefault.ID

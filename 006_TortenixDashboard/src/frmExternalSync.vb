@@ -778,7 +778,7 @@ Public Class frmExternalSync
                 ' must agree for one customer to get matching tools and output.
                 Dim eCustomer As Integer = CoreV4.Common.CurrentCustomer.CustomerNo
 
-                eq.WriteBatch(eCustomer, fileLocation, eSyncBatch, False, "", "", "", "", Nothing, AddressOf setStatusText, AddressOf setProgressValue, AddressOf setProgressMaximum, errorList)
+                eq.WriteBatch(eCustomer, fileLocation, eSyncBatch, False, "", "", "", "", Nothing, New dSetStatusText(AddressOf setStatusText), New dsetProgressValue(AddressOf setProgressValue), New dsetProgressMaximum(AddressOf setProgressMaximum), errorList)
 
                 eSyncBatch.BatchStatus = 2 ' Exported
                 eSyncBatch.BatchSubmitDate = Now

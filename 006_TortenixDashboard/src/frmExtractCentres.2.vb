@@ -25,10 +25,10 @@ Partial Public Class frmExtractCentres
         Me.tbManager.Tools.Item("Previous").SharedProps.Enabled = False
 
 
-        LookupArea(cbxArea)
-        LookupFunding(cbxChargeCategory)
-        LookupDepartment(cbxSector)
-        LookupCentre(cbxCentreSpecific)
+        ComboLookup.LookupArea(cbxArea)
+        ComboLookup.LookupFunding(cbxChargeCategory)
+        ComboLookup.LookupDepartment(cbxSector)
+        ComboLookup.LookupCentre(cbxCentreSpecific)
 
 
         Dim items As List(Of dtoActivityLookup)

@@ -17,6 +17,7 @@ Partial Public Class frmExtractSchools
 	Implements IExtract
 
 
+	Private _DynamicMenuItem As DynamicMenuItem
 	Private Property DynamicMenuItem As DynamicMenuItem
 		Get
 			Return _DynamicMenuItem

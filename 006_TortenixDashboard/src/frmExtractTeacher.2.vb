@@ -252,7 +252,7 @@ Partial Public Class frmExtractTeacher
                         End If
                     Else
                         '-- Get default Communication details for Word Mail Merge - Teacher
-                        Dim ci As List(Of CommunicationInfo) = CoreV4.Common.PluginDefinition.GetCommunicationInfo("tblTeacher")
+                        Dim ci As List(Of CoreV4.CommunicationInfo) = CoreV4.Common.PluginDefinition.GetCommunicationInfo("tblTeacher")
                         Dim wrd As New frmWordMailMerge
                         Dim dci As New DashboardCommunicationInfo
                         Dim strFileList As List(Of String) = dci.GetMultipleWordDocumentList("Teacher")
@@ -279,7 +279,7 @@ Partial Public Class frmExtractTeacher
                         Exit Sub
                     End If
                 Else
-                    Dim ci As List(Of CommunicationInfo) = CoreV4.Common.PluginDefinition.GetCommunicationInfo("tblTeacher")
+                    Dim ci As List(Of CoreV4.CommunicationInfo) = CoreV4.Common.PluginDefinition.GetCommunicationInfo("tblTeacher")
                     If As3.Display(SQL, ci(0), TortenixInsightOption) = False Then
                         CoreV4.CoreFunctions.ShowErrorMessage("There is a problem performing this action", "Open Insight")
                         Exit Sub

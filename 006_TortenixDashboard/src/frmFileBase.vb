@@ -264,7 +264,7 @@ Public Class frmFileBase
         OpenForms.Add(Me)
         ' The icon is only replaced when Product is set; otherwise the form keeps its default
         ' icon.
-        If Not Product Is Nothing Then
+        If Not Common.Product Is Nothing Then
             Me.Icon = StyleManager.Icon()
         End If
     End Sub

@@ -27,7 +27,7 @@ Public Class frmFunding
 
         Me.ActiveControl = txtFundingDsc
 
-        Dim tblParamFin As Tortenix.DataObject.Models.tblParameterFinance = Core.ParameterFinance.tblParameterFinance(CoreV4.Common.ConnectionKey)
+        Dim tblParamFin As Tortenix.DataObject.Models.tblParameterFinance = Tortenix.Dashboard.ParameterFinance.tblParameterFinance(CoreV4.Common.ConnectionKey)
         ' When finance parameters turn the short description off, the box is only hidden and
         ' UpdateData still copies its text back.
         If tblParamFin.UseFundingShortDsc = False Then

@@ -165,8 +165,8 @@ Public Class frmMergeContacts
                 ' flags. MergeCount is not reset on that early return.
                 currentmatch.Merge = False
 
-                Dim rc As ServerReplyContext = Nothing
-                Using cont As New Tortenix.Models.Contact(Common.ConnectionKey)
+                Dim rc As Tortenix.Xperios.Core.ServerReplyContext = Nothing
+                Using cont As New Tortenix.Dashboard.Contact(Common.ConnectionKey)
                     rc = cont.ContactDoManualMerge(currentmatch.PrimaryContact.ContactID, currentmatch.MatchedContact.ContactID)
                 End Using
                 If rc.Success = False Then
@@ -213,7 +213,7 @@ Public Class frmMergeContacts
     ''' </summary>
     Private Sub bwGetMatches_DoWork(sender As Object, e As ComponentModel.DoWorkEventArgs) Handles bwGetMatches.DoWork
         Dim listReplyContext As ServerObjectListReplyContext(Of dtoContactMergeSet) = Nothing
-        Using cont As New Tortenix.Models.Contact(Common.ConnectionKey)
+        Using cont As New Tortenix.Dashboard.Contact(Common.ConnectionKey)
             listReplyContext = cont.ContactGetManualMerge()
         End Using
         e.Result = listReplyContext

@@ -24,7 +24,7 @@ Partial Public Class frmParameterFinance
 
     Private Sub frmParameterFinance_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         InitialiseFunction()
-        m_tblParameterFinance = Tortenix.Manager.DataProxy.ParameterFinance.tblParameterFinance(Common.ConnectionKey)
+        m_tblParameterFinance = Tortenix.Dashboard.ParameterFinance.tblParameterFinance(Common.ConnectionKey)
         DisplayData()
         ' Reset after DisplayData so the freshly loaded values count as unchanged.
         Modified = False
@@ -36,7 +36,7 @@ Partial Public Class frmParameterFinance
 
     Public Overrides Function UpdateOK() As Boolean
         Try
-            Tortenix.Manager.DataProxy.ParameterFinance.UpdateParameterFinance(Common.ConnectionKey, UpdateContext, m_tblParameterFinance)
+            Tortenix.Dashboard.ParameterFinance.UpdateParameterFinance(Common.ConnectionKey, UpdateContext, m_tblParameterFinance)
             ' The menu is refreshed only after the update call returns without error.
             Common.DashboardConsole.updatemenu()
             Modified = False
@@ -52,7 +52,7 @@ Partial Public Class frmParameterFinance
     Public Overrides Function ClearForm() As Boolean
         Try
             ' Reloads the stored record and discards any unsaved edits.
-            m_tblParameterFinance = Tortenix.Manager.DataProxy.ParameterFinance.tblParameterFinance(Common.ConnectionKey)
+            m_tblParameterFinance = Tortenix.Dashboard.ParameterFinance.tblParameterFinance(Common.ConnectionKey)
             DisplayData()
             Modified = False
             Return True

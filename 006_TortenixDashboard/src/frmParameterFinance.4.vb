@@ -441,7 +441,7 @@ Partial Public Class frmParameterFinance
 
 		' Funding visibility comes from the education parameters, fetched through the shared
 		' connection key each time this runs, not from the finance record.
-		Dim oProxyEducationFNSetting As ParameterEducation = ParameterEducation.tblParameterEducation(CoreV4.Common.ConnectionKey)
+		Dim oProxyEducationFNSetting As DataObject.Models.tblParameterEducation = ParameterEducation.tblParameterEducation(CoreV4.Common.ConnectionKey)
 		Dim strGroupFundingSource As String
 		Dim strSubFundingSource As String
 

@@ -68,11 +68,11 @@ Partial Public Class frmParameterFinance
                 If txtFirstDiscount.Text.EndsWith("%") Then
                     ' Here the first field ends with % and the mode is money; Left drops the
                     ' last character of each field before formatting.
-                    txtFirstDiscount.Text = Format(Left(txtFirstDiscount.Text, txtFirstDiscount.Text.Length - 1), "Currency")
-                    txtSecondDiscount.Text = Format(Left(txtSecondDiscount.Text, txtSecondDiscount.Text.Length - 1), "Currency")
-                    txtThirdDiscount.Text = Format(Left(txtThirdDiscount.Text, txtThirdDiscount.Text.Length - 1), "Currency")
-                    txtFourthDiscount.Text = Format(Left(txtFourthDiscount.Text, txtFourthDiscount.Text.Length - 1), "Currency")
-                    txtFifthDiscount.Text = Format(Left(txtFifthDiscount.Text, txtFifthDiscount.Text.Length - 1), "Currency")
+                    txtFirstDiscount.Text = Format(Strings.Left(txtFirstDiscount.Text, txtFirstDiscount.Text.Length - 1), "Currency")
+                    txtSecondDiscount.Text = Format(Strings.Left(txtSecondDiscount.Text, txtSecondDiscount.Text.Length - 1), "Currency")
+                    txtThirdDiscount.Text = Format(Strings.Left(txtThirdDiscount.Text, txtThirdDiscount.Text.Length - 1), "Currency")
+                    txtFourthDiscount.Text = Format(Strings.Left(txtFourthDiscount.Text, txtFourthDiscount.Text.Length - 1), "Currency")
+                    txtFifthDiscount.Text = Format(Strings.Left(txtFifthDiscount.Text, txtFifthDiscount.Text.Length - 1), "Currency")
                 Else
                     txtFirstDiscount.Text = Format(Val(txtFirstDiscount.Text), "Currency")
                     txtSecondDiscount.Text = Format(Val(txtSecondDiscount.Text), "Currency")

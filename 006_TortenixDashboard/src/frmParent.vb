@@ -477,7 +477,7 @@ Partial Public Class frmParent
 
         Dim dto As dtoContactRelatedLookup = Me.dgPupils.ActiveRow.ListObject
         Dim FnPupil As New frmPupil
-        FnPupil.Display(formDisplayType.AddNew, dto.ID, "")
+        FnPupil.Display(formDisplayType.AddNew, dto.ID.Value, "")
 
     End Sub
 

@@ -205,11 +205,11 @@ Public Class frmPrintBase
                         Else
                             ' Counts rows of the first table across all reports, before the empty
                             ' check.
-                            RecordCount = RecordCount + Report.ReportDataSource.Tables(0).Rows.Count
+                            RecordCount = RecordCount + CType(Report.ReportDataSource, DataSet).Tables(0).Rows.Count
                             If Report.ErrorStatus = False Then
                                 ' An empty result always skips the report; only the message
                                 ' depends on SuppressNoDataWarning.
-                                If Report.ReportDataSource.Tables(0).Rows.Count = 0 Then
+                                If CType(Report.ReportDataSource, DataSet).Tables(0).Rows.Count = 0 Then
                                     If Report.SuppressNoDataWarning = False Then
                                         CoreV4.CoreFunctions.ShowMessage("The Data selection for the Report " & Report.ReportDefinitionName & " did not return any records", "Reading Data")
                                     Else
@@ -225,10 +225,10 @@ Public Class frmPrintBase
                         SetRelationships(Report)
                         setProgressText("Displaying Report - Please Wait .....")
 
-                        Report.ReportDataSource.Tables(0).TableName = Report.ReportDefinitionName
+                        CType(Report.ReportDataSource, DataSet).Tables(0).TableName = Report.ReportDefinitionName
 
                         ' AfterReportProduced runs only when the viewer reports success.
-                        If frmAnalysis.DisplayReport(Report.ReportDataSource, Report.dsReportSchemaInfo, Report.ReportDefinitionName, Report.ReportDefinition, Report.RunTimeLocalFields, Report.RunTimeLocalImages, Report.ReportSource, Report.DesignFileName, Report.SQLCmdText, ConnectorSharedData.curConnection) Then
+                        If frmAnalysis.DisplayReport(CType(Report.ReportDataSource, DataSet), Report.dsReportSchemaInfo, Report.ReportDefinitionName, Report.ReportDefinition, Report.RunTimeLocalFields, Report.RunTimeLocalImages, Report.ReportSource, Report.DesignFileName, Report.SQLCmdText, ConnectorSharedData.curConnection) Then
                             AfterReportProduced(Report)
                         End If
 

@@ -38,7 +38,7 @@ Public Class frmPrintContactZendevioLogins
         BackgroundWorker1.RunWorkerAsync()
         While Processing
             IncrementProgress()
-            Threading.Thread.Sleep(500)
+            System.Threading.Thread.Sleep(500)
             tickCount += 1
             ' The tick count maps to elapsed time at about 500 ms per tick. Tick 20 is about 10 s,
             ' tick 100 about 50 s, and tick 900 about 7.5 minutes. After tick 900 the text stays

@@ -15,7 +15,7 @@ Public Class frmPrintDebtorAllowanceLetter
         ' The Using block disposes the Debtor object once the lookup has filled the combo list.
         Using pupil As New Debtor(Common.ConnectionKey)
 
-            Tortenix.DataObject.ComboLookup.LookupPupilPayer(Me.cbxDebtor, pupil.DebtorIndividualLookup(False, "", ""))
+            ComboLookup.LookupPupilPayer(Me.cbxDebtor, pupil.DebtorIndividualLookup(False, "", ""))
         End Using
 
     End Sub

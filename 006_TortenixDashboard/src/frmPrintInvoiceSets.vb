@@ -25,7 +25,7 @@ Public Class frmPrintInvoiceSets
         For Each drInvoiceSet In dataInvoiceSets
             ' The key is the set ID as text. DefineReports sends these keys to the report as the
             ' ID list.
-            Dim tmpNode = lvAvailableInvoiceSets.Items.Add(drInvoiceSet.ID.ToString, drInvoiceSet.InvoiceSetDsc)
+            Dim tmpNode = lvAvailableInvoiceSets.Items.Add(drInvoiceSet.ID.ToString, drInvoiceSet.RecordDsc)
         Next
 
 

@@ -82,7 +82,7 @@ Public Class frmPrintPayClaimPreAdvice
         Report.RunTimeLocalFields.Add("__ReportTitle", String.Format("Pay Claim Report"))
         Report.RunTimeLocalFields.Add("__ReportBusinessName", Common.curConfiguration.BusinessName)
         Report.RunTimeLocalFields.Add("__ReportBusinessAddress", Common.curConfiguration.GetBusinessAddress())
-        Report.RunTimeLocalFields.Add("__ReportBusinessAddressSingleLine", Common.curConfiguration.GetBusinessAddressSingleLine())
+        Report.RunTimeLocalFields.Add("__ReportBusinessAddressSingleLine", Common.curConfiguration.GetBusinessAddressSingleLine(True))
         Report.RunTimeLocalFields.Add("__ReportBusinessTelNo", Common.curConfiguration.TelNo)
         Report.RunTimeLocalFields.Add("__ReportBusinessFaxNo", Common.curConfiguration.FaxNo)
         Report.RunTimeLocalFields.Add("__EmailAddress", Common.curConfiguration.EmailAddress)

@@ -12,7 +12,7 @@ Public Class frmPrintPayClaimSummary
         ' This call is required by the designer.
         InitializeComponent()
 
-        LookupTeacher(Me.cbxTeacher)
+        ComboLookup.LookupTeacher(Me.cbxTeacher)
 
         cbxPayClaimDate.ValueMember = "PayClaimProcessed"
         cbxPayClaimDate.DisplayMember = "PayClaimDateDsc"
@@ -79,7 +79,7 @@ Public Class frmPrintPayClaimSummary
             ' Parsed from the displayed text, so PayClaimDateDsc must parse with CDate. .Date
             ' drops any time part.
             rpt.ReportSQLCommand.Parameters.AddWithValue("@PayClaimProcessDate", CDate(cbxPayClaimDate.Text).Date)
-            rpt.RunTimeLocalFields.Add("__ReportTitle", String.Format("Pay Claim Summary", CoreFunctions.UserHasWorkRights.ToString))
+            rpt.RunTimeLocalFields.Add("__ReportTitle", "Pay Claim Summary")
             rpt.RunTimeLocalFields.Add("__ReportBusinessName", Common.curConfiguration.BusinessName)
             rpt.RunTimeLocalFields.Add("__ReportBusinessAddress", Common.curConfiguration.GetBusinessAddress)
             rpt.RunTimeLocalFields.Add("__ReportBusinessAddressSingleLine", Common.curConfiguration.GetBusinessAddressSingleLine(True))
@@ -87,15 +87,15 @@ Public Class frmPrintPayClaimSummary
             rpt.RunTimeLocalFields.Add("__ReportBusinessFaxNo", Common.curConfiguration.FaxNo)
             rpt.RunTimeLocalFields.Add("__EmailAddress", Common.curConfiguration.EmailAddress)
             ' The image key is added even when no logo is set, with Nothing as its value.
-            If tblParameterPortal(CoreV4.Common.ConnectionKey).HeaderLogo Is Nothing Then
+            If ParameterPortal.tblParameterPortal(CoreV4.Common.ConnectionKey).HeaderLogo Is Nothing Then
                 rpt.RunTimeLocalImages.Add("HeaderLogo", Nothing)
             Else
-                rpt.RunTimeLocalImages.Add("HeaderLogo", tblParameterPortal(CoreV4.Common.ConnectionKey).HeaderLogo)
+                rpt.RunTimeLocalImages.Add("HeaderLogo", ParameterPortal.tblParameterPortal(CoreV4.Common.ConnectionKey).HeaderLogo)
             End If
-            If tblParameterPortal(CoreV4.Common.ConnectionKey).HeaderLogo Is Nothing Then
+            If ParameterPortal.tblParameterPortal(CoreV4.Common.ConnectionKey).FooterLogo Is Nothing Then
                 rpt.RunTimeLocalImages.Add("FooterLogo", Nothing)
             Else
-                rpt.RunTimeLocalImages.Add("FooterLogo", tblParameterPortal(CoreV4.Common.ConnectionKey).HeaderLogo)
+                rpt.RunTimeLocalImages.Add("FooterLogo", ParameterPortal.tblParameterPortal(CoreV4.Common.ConnectionKey).FooterLogo)
             End If
 
             Me.Reports.Add(rpt)

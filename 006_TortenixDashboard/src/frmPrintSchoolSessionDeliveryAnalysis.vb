@@ -18,7 +18,7 @@ Public Class frmPrintSchoolSessionDeliveryAnalysis
         InitializeComponent()
 
         ' Add any initialization after the InitializeComponent() call.
-        Tortenix.CoreV4.ComboLookup.LookupSchool(cbxSchool)
+        ComboLookup.LookupSchool(cbxSchool)
         TortenixProvisionType1.Display()
     End Sub
     ''' <summary>

@@ -20,7 +20,7 @@ Public Class frmPrintServiceAdvice
         ComboLookup.LookupBillingType(cbxBillingType)
 
         'Set academic year to current
-        If Now.Month < Tortenix.DataObject.ParameterEducation.tblParameterEducation(Common.ConnectionKey).StartAcademicYearMonth Then
+        If Now.Month < Tortenix.Dashboard.ParameterEducation.tblParameterEducation(Common.ConnectionKey).StartAcademicYearMonth Then
             ' The academic year begins in StartAcademicYearMonth, so before that month it started
             ' last calendar year. For example, with a start month of 9, March 2024 gives 2023.
             cbxAcademicYear.Value = Now.Year - 1
@@ -113,10 +113,10 @@ Public Class frmPrintServiceAdvice
         Dim r As New Tortenix.Dashboard.Report(System.Reflection.Assembly.GetExecutingAssembly, "SchoolAdvice")
 
         r.ReportSQLCommand.Parameters.AddWithValue("@BillingType", cbxBillingType.Value)
-        r.ReportSQLCommand.Parameters.AddWithValue("@FromDate", New Date(cbxAcademicYear.Value, Tortenix.DataObject.ParameterEducation.tblParameterEducation(Common.ConnectionKey).StartAcademicYearMonth, 1))
+        r.ReportSQLCommand.Parameters.AddWithValue("@FromDate", New Date(cbxAcademicYear.Value, Tortenix.Dashboard.ParameterEducation.tblParameterEducation(Common.ConnectionKey).StartAcademicYearMonth, 1))
         ' The period ends the day before the next academic year starts. For example, start month 9
         ' and year 2023 give 01-Sep-2023 to 31-Aug-2024.
-        r.ReportSQLCommand.Parameters.AddWithValue("@ToDate", New Date(cbxAcademicYear.Value, Tortenix.DataObject.ParameterEducation.tblParameterEducation(Common.ConnectionKey).StartAcademicYearMonth, 1).AddYears(1).AddDays(-1))
+        r.ReportSQLCommand.Parameters.AddWithValue("@ToDate", New Date(cbxAcademicYear.Value, Tortenix.Dashboard.ParameterEducation.tblParameterEducation(Common.ConnectionKey).StartAcademicYearMonth, 1).AddYears(1).AddDays(-1))
 
         If chkSchool.Checked Then
             r.ReportSQLCommand.Parameters.AddWithValue("@SchoolID", cbxSchool.Value)
@@ -133,8 +133,8 @@ Public Class frmPrintServiceAdvice
         r.RunTimeLocalFields.Add("__ReportBusinessTelNo", Common.curConfiguration.TelNo)
         ' The title recomputes the same dates as @FromDate and @ToDate, so both must change
         ' together.
-        r.RunTimeLocalFields.Add("__ReportTitle", "Service Advice for Period " & Format(New Date(cbxAcademicYear.Value, Tortenix.DataObject.ParameterEducation.tblParameterEducation(Common.ConnectionKey).StartAcademicYearMonth, 1), "dd-MMM-yy") _
-            & " to " & Format(New Date(cbxAcademicYear.Value, Tortenix.DataObject.ParameterEducation.tblParameterEducation(Common.ConnectionKey).StartAcademicYearMonth, 1).AddYears(1).AddDays(-1), "dd-MMM-yy"))
+        r.RunTimeLocalFields.Add("__ReportTitle", "Service Advice for Period " & Format(New Date(cbxAcademicYear.Value, Tortenix.Dashboard.ParameterEducation.tblParameterEducation(Common.ConnectionKey).StartAcademicYearMonth, 1), "dd-MMM-yy") _
+            & " to " & Format(New Date(cbxAcademicYear.Value, Tortenix.Dashboard.ParameterEducation.tblParameterEducation(Common.ConnectionKey).StartAcademicYearMonth, 1).AddYears(1).AddDays(-1), "dd-MMM-yy"))
         r.ReportSQLCommand.CommandText = "rptx_SchoolContractByProvision"
         r.ReportSQLCommand.CommandType = CommandType.StoredProcedure
         r.ReportSQLCommand.CommandTimeout = 300

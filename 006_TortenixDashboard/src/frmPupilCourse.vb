@@ -148,14 +148,14 @@ Public Class frmPupilCourse
                 ' academic year and reload the activity plans.
                 dtpStartDate.Value = AcademicDate
             Else
-                Using tblBillingTypeService As New Education.BillingType(CoreV4.Common.ConnectionKey)
+                Using tblBillingTypeService As New Tortenix.Dashboard.BillingType(CoreV4.Common.ConnectionKey)
                     tblBilling = tblBillingTypeService.GetBillingType(m_tblActivityPlan.BillingType)
                     provisionType = tblBilling.ProvisionType.Value
                 End Using
                 ' Nothing for a Guid is Guid.Empty, so billing types whose provision type is the
                 ' empty guid leave the date unchanged.
                 If provisionType <> Nothing Then
-                    Using tblProvisionTypeService As New Education.ProvisionType(CoreV4.Common.ConnectionKey)
+                    Using tblProvisionTypeService As New Tortenix.Dashboard.ProvisionType(CoreV4.Common.ConnectionKey)
                         tblProvisionType = tblProvisionTypeService.GetProvisionType(provisionType)
                     End Using
                     tblProvisionPeriods = (From m In tblProvisionType.tblProvisionPeriods Where m.PeriodYear = cbxAcedemicYear.Value).ToList
@@ -287,7 +287,7 @@ Public Class frmPupilCourse
         End If
 
         If m_tblActivityPlan Is Nothing Then
-            Using mySchedule As New Education.Schedule(CoreV4.Common.ConnectionKey)
+            Using mySchedule As New Tortenix.Dashboard.Schedule(CoreV4.Common.ConnectionKey)
             End Using
             If m_tblActivityPlan Is Nothing Then
                 CoreFunctions.ShowErrorMessage("The selected Activity Plan could not be found", "Pupil Tuition")
@@ -373,7 +373,7 @@ Public Class frmPupilCourse
             End If
         End With
         Dim provisionType As DataObject.Models.tblProvisionType
-        Using tblProvisionType As New Education.ProvisionType(CoreV4.Common.ConnectionKey)
+        Using tblProvisionType As New Tortenix.Dashboard.ProvisionType(CoreV4.Common.ConnectionKey)
             provisionType = tblProvisionType.GetProvisionType(m_tblActivityPlan.ProvisionType)
         End Using
 
@@ -449,7 +449,7 @@ Public Class frmPupilCourse
         m_tblPupilTuition.CourseModuleID = m_tblActivityPlan.CourseModuleID
         m_tblPupilTuition.LatestActivity = m_tblActivityPlan.ActivityPlanDsc
         m_tblPupilTuition.LatestTeachers = m_tblActivityPlan.Teachers
-        Using contactService As New Education.Contact(CoreV4.Common.ConnectionKey)
+        Using contactService As New Tortenix.Dashboard.Contact(CoreV4.Common.ConnectionKey)
             m_tblPupilTuition.LatestVenue = contactService.GetContact(m_tblActivityPlan.VenueContactID.Value).ContactName
         End Using
 
@@ -685,7 +685,7 @@ Public Class frmPupilCourse
         Dim activityDate As Date
 
         m_tblActivityPlan = DirectCast(dgActivityPlan.ActiveRow.ListObject, DataObject.Models.tblActivityPlan)
-        Using Activity As New Education.Activity(CoreV4.Common.ConnectionKey)
+        Using Activity As New Tortenix.Dashboard.Activity(CoreV4.Common.ConnectionKey)
             tblActivity = Activity.GetActivity(m_tblActivityPlan.Activity)
         End Using
 

@@ -652,7 +652,7 @@ Public Class frmPupilWaitingList
 
         If cbxCustomer.Value Is Nothing Then
 
-            If Me.tblPupilWaitingList.tblContact.ContactCategory = Category.School Then
+            If Me.tblPupilWaitingList.tblContact.ContactCategory = CoreV4.ContactCategoryEnum.School Then
                 CoreV4.CoreFunctions.ShowErrorMessage("You must select the School", "Verify Entry")
             Else
                 CoreV4.CoreFunctions.ShowErrorMessage("You must select the Music Centre", "Verify Entry")

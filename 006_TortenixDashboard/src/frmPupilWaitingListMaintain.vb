@@ -249,7 +249,7 @@ Public Class frmPupilWaitingListMaintain
 
         ' ContactCategory is tested as a bit flag. The centre test comes first, so a contact
         ' carrying both the centre and school bits takes this branch.
-        If (WaitingListContact.ContactCategory And (E_CONTACTCATEGORY.ccCentre)) = E_CONTACTCATEGORY.ccCentre Then
+        If (WaitingListContact.ContactCategory And (CoreV4.ContactCategoryEnum.Centre)) = CoreV4.ContactCategoryEnum.Centre Then
             ComboLookup.LookupActivity(cbxActivity, "T")
             ' This replaces the key set in SetFunctionKey for the rest of the form's life.
             m_FunctionKey = "AmendCentrePupilWaitingList"
@@ -408,7 +408,7 @@ Public Class frmPupilWaitingListMaintain
             txtPupilAddress.Text = cAddress.ToString
 
             ' if this is a school waiting list get the pupils current school
-            If (tblPupilWaitingList.tblContact.ContactCategory And E_CONTACTCATEGORY.ccSchool) = E_CONTACTCATEGORY.ccSchool Then
+            If (tblPupilWaitingList.tblContact.ContactCategory And CoreV4.ContactCategoryEnum.School) = CoreV4.ContactCategoryEnum.School Then
 
 
                 ' get the pupils current school
@@ -493,7 +493,7 @@ Public Class frmPupilWaitingListMaintain
 
         ' Check the customer has been specified
         If cbxCustomer.Value Is Nothing Then
-            If (tblPupilWaitingList.tblContact.ContactCategory And E_CONTACTCATEGORY.ccSchool) = E_CONTACTCATEGORY.ccSchool Then
+            If (tblPupilWaitingList.tblContact.ContactCategory And CoreV4.ContactCategoryEnum.School) = CoreV4.ContactCategoryEnum.School Then
                 CoreV4.CoreFunctions.ShowErrorMessage("You must select the School", "Verify Entry")
             Else
                 CoreV4.CoreFunctions.ShowErrorMessage("You must select the Music Centre", "Verify Entry")

@@ -23,7 +23,7 @@ Partial Public Class frmRecordCardBase
     Private Sub ToolClick(ByVal sender As Object, ByVal e As ToolClickEventArgs) Handles tbRecordCardBase.ToolClick
         Dim blnAsked As Boolean = True
 
-        If Not ProcessStandardmenu(e.Tool.Key) Then
+        If Not RibbonExtender.ProcessStandardmenu(e.Tool.Key) Then
             Select Case e.Tool.Key
                 Case "New"
                     If RequestUpdate() Then

@@ -139,7 +139,7 @@ Partial Public Class frmRecordCardBase
         ' stored value for a field would still show the previous record's value.
         For Each userfieldKey In Me.UserFieldCtls.Keys
 
-            Dim drField = From tblUserTab In tblUserTabList, tblUserTabFields In tblUserTab.tblUserFields Where tblUserTabFields.UserFieldID = userfieldKey
+            Dim drField = From tblUserTab In tblUserTabList, tblUserTabFields In tblUserTab.tblUserFields Where tblUserTabFields.UserField = userfieldKey
             Dim dtField = (From a In drField Select a.tblUserTabFields).FirstOrDefault
             ' DataType codes 0 to 6 select the editor type. The control stored in
             ' UserFieldCtls must be of that type, or CType throws InvalidCastException. Any

@@ -606,7 +606,7 @@ Partial Class frmRecordCardBase
     Private Sub RemoveHandlers(ByVal ctl As Control)
         If TypeOf ctl Is Infragistics.Win.UltraWinEditors.UltraTextEditor Then
             RemoveHandler ctl.TextChanged, AddressOf Me.FormDataChanged
-        ElseIf TypeOf ctl Is Tortenix.CoreV4.TortenixDatePicker Then
+        ElseIf TypeOf ctl Is Tortenix.Dashboard.TortenixDatePicker Then
             RemoveHandler CType(ctl, TortenixDatePicker).ValueChanged, AddressOf Me.FormDataChanged
         ElseIf TypeOf ctl Is Infragistics.Win.UltraWinEditors.UltraCurrencyEditor Then
             RemoveHandler CType(ctl, Infragistics.Win.UltraWinEditors.UltraCurrencyEditor).ValueChanged, AddressOf Me.FormDataChanged

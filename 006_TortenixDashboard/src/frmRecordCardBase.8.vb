@@ -52,7 +52,7 @@ Partial Public Class frmRecordCardBase
                                 Return False
                             End If
                         Else
-                            CoreFunctions.ShowErrorMessage(sErrorMessage, Me.m_FunctionKey)
+                            CoreV4.CoreFunctions.ShowErrorMessage(sErrorMessage, Me.m_FunctionKey)
                             Return False
                         End If
                     Case DialogResult.No

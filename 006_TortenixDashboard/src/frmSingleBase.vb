@@ -254,7 +254,7 @@ Public Class frmSingleBase
             ' This runs only at run time. In the designer, UpdateContext stays Nothing.
             UpdateContext = New UpdateContext(CurrenttblUser.UserID, m_FunctionKey)
 
-            If Product IsNot Nothing Then
+            If Common.Product IsNot Nothing Then
                 Me.Icon = StyleManager.Icon()
                 tbSingleBase.Ribbon.ApplicationMenuButtonImage = StyleManager.LogoMenu
             End If

@@ -41,7 +41,7 @@ Public Class frmSupportTicketAttachment
                 ' For example, 3,200,000 bytes gives 3125 KB and is rejected, shown as 3.05
                 ' megabytes. The form stays open so the user can remove items.
                 If (totalSize / 1024) > 1024 * 3 Then
-                    CoreFunctions.ShowErrorMessage("The total size of the attachments can not be larger than 3 megabytes. The current total size is: " & Format(Math.Round(totalSize / 1024 / 1024, 2), "0.00") & " megabytes.", "Upload Attachment")
+                    CoreV4.CoreFunctions.ShowErrorMessage("The total size of the attachments can not be larger than 3 megabytes. The current total size is: " & Format(Math.Round(totalSize / 1024 / 1024, 2), "0.00") & " megabytes.", "Upload Attachment")
                     Return
                 End If
                 RaiseEvent AttachmentsAdded(listOfSupportTicketAttachments)
@@ -55,7 +55,7 @@ Public Class frmSupportTicketAttachment
                     ' The size comes from FileInfo before any bytes are read. The limit is 2048
                     ' KB, so a file of exactly 2,097,152 bytes is accepted.
                     If (theFile.Length / 1024) > 1024 * 2 Then
-                        CoreFunctions.ShowErrorMessage("The attach size can not be greater than 2 megabytes", "Upload Attachment")
+                        CoreV4.CoreFunctions.ShowErrorMessage("The attach size can not be greater than 2 megabytes", "Upload Attachment")
                         localSupportTicketAttachment.AttachmentName = ""
                         Return
                     Else
@@ -73,7 +73,7 @@ Public Class frmSupportTicketAttachment
                         localSupportTicketAttachment.Attachment = buffer
 
                     Catch ex As Exception
-                        CoreFunctions.ShowMessage("The attachment cannot be accessed at the moment.  Please check that you do not currently have the attachment open in another process and that you have access rights to open this file", "Add Attachment")
+                        CoreV4.CoreFunctions.ShowMessage("The attachment cannot be accessed at the moment.  Please check that you do not currently have the attachment open in another process and that you have access rights to open this file", "Add Attachment")
                         Return
                     End Try
 
@@ -107,7 +107,7 @@ Public Class frmSupportTicketAttachment
                     dgSupportTicketAttachments.DataBind()
                     toggleButtons()
                 Else
-                    CoreFunctions.ShowMessage("No image found in the clipboard", "Upload Attachment")
+                    CoreV4.CoreFunctions.ShowMessage("No image found in the clipboard", "Upload Attachment")
                 End If
 
             Case "RemoveAttachment"

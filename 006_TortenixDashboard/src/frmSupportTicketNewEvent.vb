@@ -130,7 +130,7 @@ Public Class frmSupportTicketNewEvent
                                                   Environment.NewLine,
                                                   FileVersionInfo.GetVersionInfo(System.Reflection.Assembly.GetExecutingAssembly().Location).ProductVersion,
                                                   Environment.NewLine,
-                                                  DotNetVersion.GetDotNetVersion))
+                                                  CoreV4.DotNetVersion.GetDotNetVersion))
                     m_supportTicketEvent.EventDetail = rtbDetail.Text
                     m_supportTicketEvent.EventType = "U"
                     m_supportTicketEvent.LoginName = Common.CurrenttblUser.DomainLoginID

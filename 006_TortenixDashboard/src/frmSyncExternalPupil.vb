@@ -20,7 +20,7 @@ Public Class frmSyncExternalPupil
     Public Overrides Function StartProcess() As Boolean
 
         Using pupil As New Pupil(Tortenix.CoreV4.Common.ConnectionKey)
-            Dim pupilIDList = pupil.GetExternalPupilIDs(Tortenix.CoreV4.Common.ConnectionKey)
+            Dim pupilIDList = pupil.GetExternalPupilIDs()
             ' The same sync time is passed with every batch.
             Dim syncTime As DateTime = Now()
             Dim syncBatchSize As Integer = 100

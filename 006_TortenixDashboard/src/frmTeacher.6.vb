@@ -102,7 +102,7 @@ Partial Public Class frmTeacher
 
                     ' UserAccess is a bit flag. The result is nonzero only when the CanView bit is
                     ' set, and only then does the Activity ribbon replace the others.
-                    If m_TeacherActivityUserAccess And DataObject.Models.tblProfileUserPublish.UserAccess.CanView Then
+                    If m_TeacherActivityUserAccess And UserAccess.CanView Then
                         HideRibbonTab("Schedule", "Home")
                         HideRibbonTab("PayScale", "Home")
                         HideRibbonTab("Correspondence", "Home")

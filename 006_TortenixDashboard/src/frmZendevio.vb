@@ -29,7 +29,7 @@ Public Class frmZendevio
         InitializeComponent()
         ' Add any initialization after the InitializeComponent() call.
         Dim tpList As New List(Of DataObject.dtoTeacherLookup)
-        Using Teacher As New Tortenix.Teacher(Tortenix.CoreV4.Common.ConnectionKey)
+        Using Teacher As New Tortenix.Dashboard.Teacher(Tortenix.CoreV4.Common.ConnectionKey)
             tpList = Teacher.TeacherLookup(False)
         End Using
 

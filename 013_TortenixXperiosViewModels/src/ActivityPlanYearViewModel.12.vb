@@ -103,8 +103,8 @@ Partial Public Class ActivityPlanYearViewModel
           ' Owner is the schedule owner.
           If ActivityPlanViewModelCollection.ScheduleOwnerType = ScheduleOwnerTypeEnum.TuitionLesson OrElse
              ActivityPlanViewModelCollection.ScheduleOwnerType = ScheduleOwnerTypeEnum.TrainingSession Then
-            If SomeDiaryViewModel.ContactCategory = ContactCategoryEnum.SchoolClosed OrElse
-               SomeDiaryViewModel.ContactCategory = ContactCategoryEnum.CentreClosed Then
+            If SomeDiaryViewModel.ContactCategory = ContactCategoryEnum.School OrElse
+               SomeDiaryViewModel.ContactCategory = ContactCategoryEnum.Centre Then
               ' The Guid is stored as an upper-case string, e.g. "0A1B..." rather than "0a1b...".
               SomeDiaryViewModel.OwningResourceId = ActivityPlanViewModelCollection.ScheduleOwnerID.ToString.ToUpper
               SomeDiaryViewModel.OwningCalendarId = "cal1"
@@ -116,10 +116,10 @@ Partial Public Class ActivityPlanYearViewModel
 
           ' For closure entries the Owner is a school or centre ID, so it goes into the matching
           ' link field.
-          If SomeDiaryViewModel.ContactCategory = ContactCategoryEnum.SchoolClosed Then
+          If SomeDiaryViewModel.ContactCategory = ContactCategoryEnum.School Then
             aNewLKDiaryModel.SchoolID = SomeDiaryViewModel.Owner
           End If
-          If SomeDiaryViewModel.ContactCategory = ContactCategoryEnum.CentreClosed Then
+          If SomeDiaryViewModel.ContactCategory = ContactCategoryEnum.Centre Then
             aNewLKDiaryModel.CentreID = SomeDiaryViewModel.Owner
           End If
           If SomeDiaryViewModel.ContactCategory = ContactCategoryEnum.Teacher Then
@@ -211,8 +211,8 @@ Partial Public Class ActivityPlanYearViewModel
         End If
         ' This runs for every entry, new, edited or deleted, so closure entries always notify
         ' TeacherNames.
-        If SomeDiaryViewModel.ContactCategory = ContactCategoryEnum.SchoolClosed OrElse
-           SomeDiaryViewModel.ContactCategory = ContactCategoryEnum.CentreClosed Then
+        If SomeDiaryViewModel.ContactCategory = ContactCategoryEnum.School OrElse
+           SomeDiaryViewModel.ContactCategory = ContactCategoryEnum.Centre Then
           SomeDiaryViewModel.RaisePropertyChanged("TeacherNames")
         End If
       Next

@@ -242,10 +242,10 @@ Partial Public Class ActivityPlanYearViewModel
         ExpectedAttendance = 0
         ActualAttendance = 0
         Try
-            ' Only diaries for this plan year that are class sessions or appointments are
+            ' Only diaries for this plan year held by a school or centre (its session entries) are
             ' counted. The If(..., False) turns a comparison that yields Nothing into False,
             ' so diaries with a null year or category are left out.
-            Dim DiaryList = ActivityPlanViewModelCollection.DiaryViewModelCollection.VmList.ToList.Where(Function(itm) If(itm.ActivityPlanYear = Me.ActivityPlanYear AndAlso (itm.ContactCategory = Models.XperiosEnums.ContactCategoryEnum.ClassSession OrElse itm.ContactCategory = Models.XperiosEnums.ContactCategoryEnum.Appointment), False)).ToList
+            Dim DiaryList = ActivityPlanViewModelCollection.DiaryViewModelCollection.VmList.ToList.Where(Function(itm) If(itm.ActivityPlanYear = Me.ActivityPlanYear AndAlso (itm.ContactCategory = Models.XperiosEnums.ContactCategoryEnum.School OrElse itm.ContactCategory = Models.XperiosEnums.ContactCategoryEnum.Centre), False)).ToList
             For Each itm In DiaryList 'SC-2051
                 'Tally Task Results
                 If itm.TaskResult Is Nothing Then

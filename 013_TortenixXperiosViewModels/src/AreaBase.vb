@@ -31,7 +31,7 @@ Public MustInherit Class AreaBase
 
 
     <Browsable(False)>
-    Public ReadOnly Property VisibleHeight(EvaluatorAssembly As Object, DataItem As DataRow) As Short
+    Default Public ReadOnly Property VisibleHeight(EvaluatorAssembly As Object, DataItem As DataRow) As Short
         Get
 
             ' A hidden area returns 0 without asking its sub-areas. Otherwise each hidden
@@ -53,7 +53,7 @@ Public MustInherit Class AreaBase
 
 
     <Browsable(False)>
-    Public ReadOnly Property VisibleHeight(EvaluatorAssembly As Object) As Short
+    Default Public ReadOnly Property VisibleHeight(EvaluatorAssembly As Object) As Short
         Get
 
             ' Same rule as the overload above, but the formulas are evaluated against the

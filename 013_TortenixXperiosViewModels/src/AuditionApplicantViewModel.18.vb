@@ -70,7 +70,7 @@ Partial Public Class AuditionApplicantViewModel
    ''' Each step runs only if the one before it succeeded. Modified is cleared and lookups are
    ''' refreshed only after the save and the after-update code both succeed.
    ''' </summary>
-   Protected Overrides Async Function UpdateItemAsync() As Task(Of ServerReplyContext)
+   Protected Async Function UpdateItemAsync() As Task(Of ServerReplyContext)
       Dim reply As ServerReplyContext
 
       reply = Await Me.BeforeUpdateUserCodeAsync()
@@ -94,13 +94,13 @@ Partial Public Class AuditionApplicantViewModel
       Return reply
    End Function
 
-   Protected Overrides Async Function BeforeLoadActivityAsync() As Task(Of ServerReplyContext)
+   Protected Async Function BeforeLoadActivityAsync() As Task(Of ServerReplyContext)
       If Me.LoadLookupsAsync().Result Then
       End If
       Return New ServerReplyContext
    End Function
 
-   Protected Overrides Async Function InitExecutorAsync() As Task(Of Boolean)
+   Protected Async Function InitExecutorAsync() As Task(Of Boolean)
    End Function
 
 #End Region

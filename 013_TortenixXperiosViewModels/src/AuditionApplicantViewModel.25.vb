@@ -46,10 +46,10 @@ Partial Public Class AuditionApplicantViewModel
     End If
   End Sub
 
-  Protected Async Sub LoadPupilID_PupilLKLookupItem()
+  Public Async Function EnsurePupilID_PupilLKLoadedAsync() As Task
     ' PupilID_PupilLK
     If Not Me.m_PupilID_PupilLK Is Nothing Then
-      If Not (Me.m_PupilID_PupilLK.ID <> Me.PupilID).GetValueOrDefault() Then Exit Sub
+      If Not (Me.m_PupilID_PupilLK.ID <> Me.PupilID).GetValueOrDefault() Then Exit Function
     End If
     Dim oResponse5 As ServerLKModelReplyContext(Of LKPupilModel) = Await New PupilProxy(Me.UseMaster, False).PupilLookupItemAsync(CType(Me.PupilID, Guid))
     If Not oResponse5.Success Then
@@ -60,17 +60,17 @@ Partial Public Class AuditionApplicantViewModel
       MyBase.RaisePropertyChanged("PupilID_DisplayName")
       Me.LookupPopulated("PupilID_PupilLK")
     End If
-  End Sub
+  End Function
 
   ''' <summary>
   ''' There is nothing to adjust, so this always reports success.
   ''' </summary>
-  Public Overrides Async Function FixBeforeSave() As Task(Of ServerReplyContext)
+  Public Async Function FixBeforeSave() As Task(Of ServerReplyContext)
     ' Nothing to fix
     Return Await Task.FromResult(New ServerReplyContext)
   End Function
 
-  Public Overrides Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
+  Public Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
     If Not Me.AuditionItemsLoaded Then
       ' Load Audition Applicant Items
       Dim oresponseProducLine As ServerLKModelListReplyContext(Of LKAuditionApplicantItemModel) = Await New AuditionApplicantItemProxy().AuditionApplicantItemLookupByAuditionApplicantAsync(Me.AuditionApplicant)
@@ -93,7 +93,7 @@ Partial Public Class AuditionApplicantViewModel
   End Function
 
 
-  Public Overrides Async Function LoadAsync() As Task(Of ServerReplyContext)
+  Public Async Function LoadAsync() As Task(Of ServerReplyContext)
     ' A failure here skips the lookups and the item collection entirely.
     Using response As ServerReplyContext = Await Me.EnsureItemLoadedAsync()
       If Not response.Success Then

@@ -28,14 +28,14 @@ Partial Public Class AuditionApplicantViewModel
     ''' copy. The first failed reply is returned, and the later steps, including clearing
     ''' Modified, do not run.
     ''' </summary>
-    Public Overrides Async Function UpdateUserCodeAsync() As Task(Of ServerReplyContext)
+    Public Async Function UpdateUserCodeAsync() As Task(Of ServerReplyContext)
 
         Dim Reply As ServerReplyContext = Await Me.BeforeUpdateUserCodeAsync()
         If Reply.Success = False Then Return Reply
 
         ' The same proxy is reused for the sync copy below.
         Dim ClientProxy As New AuditionApplicantProxy(Me.UseMaster, False)
-        Reply = Await ClientProxy.UpdateAuditionApplicantAsync(Me.ItemModel)
+        Reply = Await ClientProxy.UpdateAuditionApplicantModelAsync(Me.ItemModel)
         If Reply.Success = False Then Return Reply
 
         Reply = Await Me.AfterUpdateUserCodeAsync()
@@ -65,11 +65,11 @@ Partial Public Class AuditionApplicantViewModel
 
 #Region " LKDataLoadable Overrides "
 
-    Public Overrides Async Function LoadLookupsForEditModeAsync() As Task(Of Boolean)
+    Public Async Function LoadLookupsForEditModeAsync() As Task(Of Boolean)
 
         ' The base result is not passed on. This always marks lookups as loaded and reports
         ' success.
-        Await MyBase.LoadLookupsForEditModeAsync()
+        Await MyBase.LoadLookupsAsync()
 
         Me.LookupsLoaded = True
 
@@ -94,7 +94,7 @@ Partial Public Class AuditionApplicantViewModel
             If Not ReplyModel.Success Then
                 DisplayErrorMessage("Lookup AuditionTimeSlot", ReplyModel.ErrorContext, Nothing)
             Else
-                Me.m_AuditionTimeSlot_AuditionTimeSlotLK = New AuditionTimeSlotViewModel.LKAuditionTimeSlotViewModel() With {.LKAuditionTimeSlotModel = ReplyModel.Model}
+                Me.m_AuditionTimeSlot_AuditionTimeSlotLK = New LKAuditionTimeSlotViewModel() With {.LKAuditionTimeSlotModel = ReplyModel.Model}
                 ' Both names are raised so bindings on the lookup and on the display name
                 ' refresh together.
                 Me.RaisePropertyChanged("AuditionTimeSlot_AuditionTimeSlotLK")

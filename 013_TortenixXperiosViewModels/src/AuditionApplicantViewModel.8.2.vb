@@ -160,7 +160,7 @@ Partial Public Class AuditionApplicantViewModel
         ' AuditionTimeSlot changes. Only a later read sees the loaded value. Each read made while
         ' the cache is still missing or mismatched starts another load.
         System.Threading.Tasks.Task.Run(Async Function() As Task
-                                          m_AuditionTimeSlot_AuditionTimeSlotLK = Await EnsureAuditionTimeSlotLK()
+                                          Await EnsureAuditionTimeSlot_AuditionTimeSlotLKLoadedAsync()
                                         End Function)
       End If
       Return m_AuditionTimeSlot_AuditionTimeSlotLK

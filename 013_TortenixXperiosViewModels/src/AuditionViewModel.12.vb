@@ -119,7 +119,7 @@ Partial Public Class AuditionViewModel
 
 		' Either slot may be missing. The destination gains a place and the source loses one.
 		If DestinationTimeSlot.HasValue Then
-			Dim DestinationTimeSlotVM = AuditionTimeSlotViewModelCollection.VmFilteredList.Where(Function(tsvm) tsvm.ID = DestinationTimeSlot).FirstOrDefault
+			Dim DestinationTimeSlotVM = AuditionTimeSlotViewModelCollection.VmFilteredList.Where(Function(tsvm) tsvm.AuditionTimeSlot = DestinationTimeSlot).FirstOrDefault
 
 			If DestinationTimeSlotVM IsNot Nothing Then
 				With DestinationTimeSlotVM
@@ -130,7 +130,7 @@ Partial Public Class AuditionViewModel
 		End If
 
 		If SourceTimeSlot.HasValue Then
-			Dim SourceTimeSlotVM = AuditionTimeSlotViewModelCollection.VmFilteredList.Where(Function(tsvm) tsvm.ID = SourceTimeSlot).FirstOrDefault
+			Dim SourceTimeSlotVM = AuditionTimeSlotViewModelCollection.VmFilteredList.Where(Function(tsvm) tsvm.AuditionTimeSlot = SourceTimeSlot).FirstOrDefault
 
 			If SourceTimeSlotVM IsNot Nothing Then
 				With SourceTimeSlotVM

@@ -401,17 +401,17 @@ Partial Public Class CommunicationsViewModel
                 ' Value 0 and PersonalEmail1 both resolve to the work email.
                 Case 0
                     FromEmail = FromEmailList.Where(Function(x) x.Email = CurrentUserModel.ContactModel.WorkEmail).FirstOrDefault
-                Case ContactModel.EmailNoEnum.BusinessEmail
+                Case UserModel.DefaultSendEmailEnum.BusinessEmail
                     FromEmail = FromEmailList.Where(Function(x) x.Email = CurrentConfiguration.FromEmail).FirstOrDefault
-                Case ContactModel.EmailNoEnum.PersonalEmail1
+                Case UserModel.DefaultSendEmailEnum.WorkEmail
                     FromEmail = FromEmailList.Where(Function(x) x.Email = CurrentUserModel.ContactModel.WorkEmail).FirstOrDefault
-                Case ContactModel.EmailNoEnum.AdditionalEmail1
+                Case UserModel.DefaultSendEmailEnum.AdditionalEmail1
                     FromEmail = FromEmailList.Where(Function(x) x.Email = CurrentUserModel.AdditionalEmail1).FirstOrDefault
-                Case ContactModel.EmailNoEnum.AdditionalEmail2
+                Case UserModel.DefaultSendEmailEnum.AdditionalEmail2
                     FromEmail = FromEmailList.Where(Function(x) x.Email = CurrentUserModel.AdditionalEmail2).FirstOrDefault
-                Case ContactModel.EmailNoEnum.AdditionalEmail3
+                Case UserModel.DefaultSendEmailEnum.AdditionalEmail3
                     FromEmail = FromEmailList.Where(Function(x) x.Email = CurrentUserModel.AdditionalEmail3).FirstOrDefault
-                Case ContactModel.EmailNoEnum.AdditionalEmail4
+                Case UserModel.DefaultSendEmailEnum.AdditionalEmail4
                     FromEmail = FromEmailList.Where(Function(x) x.Email = CurrentUserModel.AdditionalEmail4).FirstOrDefault
             End Select
 

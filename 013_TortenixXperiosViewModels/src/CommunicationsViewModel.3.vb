@@ -179,7 +179,7 @@ Partial Public Class CommunicationsViewModel
 
         ' Back, Send, Cc/Bcc, Sender and Attach depend on LKContactsVisible, so the toolbar
         ' has to be refreshed after every change here.
-        RefreshToolbarOnce()
+        ToolbarCoordinator.RefreshToolbarOnce()
         RaisePropertyChanged("SearchContacts_Header")
 
 

@@ -60,7 +60,7 @@ Partial Public Class CommunicationsViewModel
 
                     ' The result has the form
                     ' "<portal>/Admin/Weblink/<CustomerID>?weblink=<GUID>".
-                    Dim linkAddress As String = $"{Xperios.Models.WebPortal.WebPortalAddress(Xperios.DataProxy.ProxyHelper.LiveOrTest(), XperiosViewModel.CurrentCustomerModel.CustomerPrefix)}/Admin/Weblink/{XperiosViewModel.CurrentCustomerModel.CustomerID.ToString()}?weblink={WebLinkModel.WebLink.ToString()}"
+                    Dim linkAddress As String = $"{Xperios.Models.WebPortal.WebPortalAddress(ProxyHelper.LiveOrTest(), XperiosViewModel.CurrentCustomerModel.CustomerPrefix)}/Admin/Weblink/{XperiosViewModel.CurrentCustomerModel.CustomerID.ToString()}?weblink={WebLinkModel.WebLink.ToString()}"
 
                     jrecipient.CommunicationInfoModel.SubstitutionValues = $"{XperiosViewModel.CurrentConfiguration.BusinessName}|{jrecipient.FirstName}|{linkAddress}|{XperiosViewModel.CurrentConfiguration.EnquiryTelNo}|{ReplyEmail.Email}|{XperiosViewModel.CurrentUserModel.ContactModel.FirstName}"
                 End If

@@ -205,7 +205,7 @@ Partial Public Class CommunicationsViewModel
                             Dim SubstitutionPropertyName = "{" & UsedProperty & "}"
                             ' A tag is looked up and replaced only when the text contains it, so
                             ' unused property names cost no GetSub call.
-                            If SMSText.Contains(SubstitutionPropertyName, StringComparison.CurrentCulture) Then
+                            If SMSText.IndexOf(SubstitutionPropertyName, StringComparison.CurrentCulture) >= 0 Then
                                 Dim ReplaceText As String = Me.GetSub(UsedProperty, CommunicationInfoViewModel.CommunicationInfoModel, ContactModel)
                                 'replace the substitution string with value
                                 SMSText = SMSText.Replace(SubstitutionPropertyName, ReplaceText)

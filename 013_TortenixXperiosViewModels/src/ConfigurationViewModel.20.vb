@@ -29,7 +29,7 @@ Partial Public Class ConfigurationViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = RecordCardBaseViewModel.ViewModeEnum.View Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' In View mode, a discount of exactly 0 hides the field, so a stored zero
                         ' and an unset value look the same to the user. In every other view mode
                         ' the field is shown.
@@ -149,7 +149,7 @@ Partial Public Class ConfigurationViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = RecordCardBaseViewModel.ViewModeEnum.View Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' In VB, Nothing compares equal to "". A type that is Nothing therefore
                         ' hides this field in View mode, exactly like an empty string.
                         If SiblingDiscountType = "" Then
@@ -256,7 +256,7 @@ Partial Public Class ConfigurationViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = RecordCardBaseViewModel.ViewModeEnum.View Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' Both "" and Nothing hide the text in View mode when the user has not set
                         ' visibility.
                         If SignSLAText = "" Then
@@ -324,7 +324,7 @@ Partial Public Class ConfigurationViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = RecordCardBaseViewModel.ViewModeEnum.View Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         If SLAChangeText = "" Then
                             Return False
                         Else
@@ -457,7 +457,7 @@ Partial Public Class ConfigurationViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = RecordCardBaseViewModel.ViewModeEnum.View Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' A period of 0 hides the field in View mode. This is the same outcome as
                         ' a missing ItemModel.
                         If SLASignRequestReminderPeriod = 0 Then
@@ -529,7 +529,7 @@ Partial Public Class ConfigurationViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = RecordCardBaseViewModel.ViewModeEnum.View Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         If SLASignRequestSubject = "" Then
                             Return False
                         Else
@@ -596,7 +596,7 @@ Partial Public Class ConfigurationViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = RecordCardBaseViewModel.ViewModeEnum.View Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         If StandardInvoiceHeading = "" Then
                             Return False
                         Else
@@ -665,7 +665,7 @@ Partial Public Class ConfigurationViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = RecordCardBaseViewModel.ViewModeEnum.View Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' A month of 0 hides the field in View mode. Every value from 1 upward
                         ' shows it.
                         If StartAcademicYearMonth = 0 Then
@@ -867,7 +867,7 @@ Partial Public Class ConfigurationViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If ViewMode = RecordCardBaseViewModel.ViewModeEnum.View Then
+                    If ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         If StdEmailTemplateHighlightColourHex = "" Then
                             Return False
                         Else

@@ -223,7 +223,7 @@ Partial Public Class ConfigurationViewModel
 
             Dim OriginalValue As Integer = ItemModel.SwitchBackToHomeDelay
             If ChangePropertyValue(Of Integer)(ItemModel.SwitchBackToHomeDelay, Value, NameOf(SwitchBackToHomeDelay)) Then RaisePropertyChanged(NameOf(SwitchBackToHomeDelay))
-            PropertyModified(NameOf(SwitchBackToHomeDelay), OriginalValue, Value)
+            PropertyModified(NameOf(SwitchBackToHomeDelay), OriginalValue)
         End Set
     End Property
 
@@ -289,7 +289,7 @@ Partial Public Class ConfigurationViewModel
             ' No range check is done here. Whatever Integer arrives is passed to
             ' ChangePropertyValue and tracked unchanged.
             If ChangePropertyValue(Of Integer)(ItemModel.SwitchToNextYearMonthNo, Value, NameOf(SwitchToNextYearMonthNo)) Then RaisePropertyChanged(NameOf(SwitchToNextYearMonthNo))
-            PropertyModified(NameOf(SwitchToNextYearMonthNo), OriginalValue, Value)
+            PropertyModified(NameOf(SwitchToNextYearMonthNo), OriginalValue)
         End Set
     End Property
 
@@ -361,7 +361,7 @@ Partial Public Class ConfigurationViewModel
 
             Dim OriginalValue As String = ItemModel.TelNo
             If ChangePropertyValue(Of String)(ItemModel.TelNo, Value, NameOf(TelNo)) Then RaisePropertyChanged(NameOf(TelNo))
-            PropertyModified(NameOf(TelNo), OriginalValue, Value)
+            PropertyModified(NameOf(TelNo), OriginalValue)
         End Set
     End Property
 
@@ -429,7 +429,7 @@ Partial Public Class ConfigurationViewModel
 
             Dim OriginalValue As Byte = ItemModel.TermlyAdvancePaymentDays
             If ChangePropertyValue(Of Byte)(ItemModel.TermlyAdvancePaymentDays, Value, NameOf(TermlyAdvancePaymentDays)) Then RaisePropertyChanged(NameOf(TermlyAdvancePaymentDays))
-            PropertyModified(NameOf(TermlyAdvancePaymentDays), OriginalValue, Value)
+            PropertyModified(NameOf(TermlyAdvancePaymentDays), OriginalValue)
         End Set
     End Property
 
@@ -549,7 +549,7 @@ Partial Public Class ConfigurationViewModel
 
             Dim OriginalValue As String = ItemModel.Town
             If ChangePropertyValue(Of String)(ItemModel.Town, Value, NameOf(Town)) Then RaisePropertyChanged(NameOf(Town))
-            PropertyModified(NameOf(Town), OriginalValue, Value)
+            PropertyModified(NameOf(Town), OriginalValue)
         End Set
     End Property
 
@@ -613,7 +613,7 @@ Partial Public Class ConfigurationViewModel
 
             Dim OriginalValue As String = ItemModel.TwitterFeed
             If ChangePropertyValue(Of String)(ItemModel.TwitterFeed, Value, NameOf(TwitterFeed)) Then RaisePropertyChanged(NameOf(TwitterFeed))
-            PropertyModified(NameOf(TwitterFeed), OriginalValue, Value)
+            PropertyModified(NameOf(TwitterFeed), OriginalValue)
         End Set
     End Property
 

@@ -53,8 +53,8 @@ Public Class Configuration_CheckSecurityProtocolsViewModelCollection
 
 #Region "ListViewModelCollectionLoading"
 
-    Public Async Function GetItemsAsync(User As System.Guid, EntityType As Integer, EntityID As System.Guid, SecurityMode As Integer, SecurityContext As Integer) As System.Threading.Tasks.Task(Of Tortenix.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.Configuration_CheckSecurityProtocolsModel))
-        Dim _ServerReply As Tortenix.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.Configuration_CheckSecurityProtocolsModel)
+    Public Async Function GetItemsAsync(User As System.Guid, EntityType As Integer, EntityID As System.Guid, SecurityMode As Integer, SecurityContext As Integer) As System.Threading.Tasks.Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.Configuration_CheckSecurityProtocolsModel))
+        Dim _ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.Configuration_CheckSecurityProtocolsModel)
 
         ' The reply is returned even when Success is False, so callers can read the failure.
         _ServerReply = Await New Tortenix.Xperios.DataProxy.ConfigurationProxy(UseMaster, False).CheckSecurityProtocolsAsync(User, EntityType, EntityID, SecurityMode, SecurityContext)
@@ -64,7 +64,7 @@ Public Class Configuration_CheckSecurityProtocolsViewModelCollection
         Return _ServerReply
     End Function
 
-    Private Async Function LoadListAsync(ServerReply As Tortenix.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.Configuration_CheckSecurityProtocolsModel)) As System.Threading.Tasks.Task
+    Private Async Function LoadListAsync(ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.Configuration_CheckSecurityProtocolsModel)) As System.Threading.Tasks.Task
         If (ServerReply.Success = True) Then
             ' The list is cleared only after a successful reply, so a failed call keeps the rows
             ' already shown.

@@ -74,7 +74,7 @@ Partial Public Class ConsultationEventServiceTypeViewModelCollection
             For Each _model In _reply.ModelList
                 ' When the list is kept, items whose UID is already in VmList are skipped so
                 ' repeated loads do not add duplicates; after a clear the check is not needed.
-                If Not ClearList AndAlso Me.VmList.Any(Function(f) f.UID = _model.UID) Then
+                If Not ClearList AndAlso Me.VmList.Any(Function(f) f.ConsultationEventServiceType = _model.ID) Then
                     Continue For
                 End If
                 _vm = New ConsultationEventServiceTypeViewModel(Me, True, Nothing, New LKConsultationEventServiceTypeViewModel() With {.LKConsultationEventServiceTypeModel = _model}, False)
@@ -98,7 +98,7 @@ Partial Public Class ConsultationEventServiceTypeViewModelCollection
             For Each _model In _reply.ModelList
                 ' Same duplicate rule as the activity plan lookup: skip UIDs already in VmList
                 ' unless the list was just cleared.
-                If Not ClearList AndAlso Me.VmList.Any(Function(f) f.UID = _model.UID) Then Continue For
+                If Not ClearList AndAlso Me.VmList.Any(Function(f) f.ConsultationEventServiceType = _model.ID) Then Continue For
                 _vm = New ConsultationEventServiceTypeViewModel(Me, True, Nothing, New LKConsultationEventServiceTypeViewModel() With {.LKConsultationEventServiceTypeModel = _model}, False)
                 Await _vm.InitialiseDataloadAsync
             Next '_model

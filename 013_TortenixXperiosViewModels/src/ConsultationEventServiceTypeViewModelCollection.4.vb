@@ -29,7 +29,7 @@ Partial Public Class ConsultationEventServiceTypeViewModelCollection
             For Each Model As LKConsultationEventServiceTypeModel In VReply.ModelList
                 ' Duplicates are checked by Model.ID only when appending. After a clear, repeated
                 ' IDs within one reply are all loaded.
-                If False = ClearList AndAlso Me.VmList.Any(Function(i) i.Model.ID = Model.ID) Then Continue For
+                If False = ClearList AndAlso Me.VmList.Any(Function(i) i.ConsultationEventServiceType = Model.ID) Then Continue For
                 ' Items are initialised one at a time in reply order; each load finishes before
                 ' the next starts.
                 Await (New ConsultationEventServiceTypeViewModel(Me, True, Nothing, New LKConsultationEventServiceTypeViewModel With {.LKConsultationEventServiceTypeModel = Model}, False)).InitialiseDataloadAsync()
@@ -49,7 +49,7 @@ Partial Public Class ConsultationEventServiceTypeViewModelCollection
             If Not VReply.Success Then Return (VReply.ToServerReplyContext())
 
             For Each Model As LKConsultationEventServiceTypeModel In VReply.ModelList
-                If False = ClearList AndAlso Me.VmList.Any(Function(i) i.Model.ID = Model.ID) Then Continue For
+                If False = ClearList AndAlso Me.VmList.Any(Function(i) i.ConsultationEventServiceType = Model.ID) Then Continue For
                 Await (New ConsultationEventServiceTypeViewModel(Me, True, Nothing, New LKConsultationEventServiceTypeViewModel With {.LKConsultationEventServiceTypeModel = Model}, False)).InitialiseDataloadAsync()
             Next
         End Using
@@ -67,7 +67,7 @@ Partial Public Class ConsultationEventServiceTypeViewModelCollection
             If Not VReply.Success Then Return (VReply.ToServerReplyContext())
 
             For Each Model As LKConsultationEventServiceTypeModel In VReply.ModelList
-                If False = ClearList AndAlso Me.VmList.Any(Function(i) i.Model.ID = Model.ID) Then Continue For
+                If False = ClearList AndAlso Me.VmList.Any(Function(i) i.ConsultationEventServiceType = Model.ID) Then Continue For
                 Await (New ConsultationEventServiceTypeViewModel(Me, True, Nothing, New LKConsultationEventServiceTypeViewModel With {.LKConsultationEventServiceTypeModel = Model}, False)).InitialiseDataloadAsync()
             Next
         End Using
@@ -85,7 +85,7 @@ Partial Public Class ConsultationEventServiceTypeViewModelCollection
             If Not VReply.Success Then Return (VReply.ToServerReplyContext())
 
             For Each Model As LKConsultationEventServiceTypeModel In VReply.ModelList
-                If False = ClearList AndAlso Me.VmList.Any(Function(i) i.Model.ID = Model.ID) Then Continue For
+                If False = ClearList AndAlso Me.VmList.Any(Function(i) i.ConsultationEventServiceType = Model.ID) Then Continue For
                 Await (New ConsultationEventServiceTypeViewModel(Me, True, Nothing, New LKConsultationEventServiceTypeViewModel With {.LKConsultationEventServiceTypeModel = Model}, False)).InitialiseDataloadAsync()
             Next
         End Using

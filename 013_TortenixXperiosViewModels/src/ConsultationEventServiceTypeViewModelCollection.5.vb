@@ -18,7 +18,7 @@ Partial Public Class ConsultationEventServiceTypeViewModelCollection
                 ' With ClearList off, items whose ID is already listed are skipped so a reload
                 ' does not duplicate them. With it on, the list was emptied first and every
                 ' returned item is added.
-                If ClearList OrElse Not VmList.Any(Function(m) m.Model.ID = item.ID) Then
+                If ClearList OrElse Not VmList.Any(Function(m) m.ConsultationEventServiceType = item.ID) Then
                     Await New ConsultationEventServiceTypeViewModel(Me, True, Nothing, New LKConsultationEventServiceTypeViewModel With {.LKConsultationEventServiceTypeModel = item}, False).InitialiseDataloadAsync()
                 End If
             Next

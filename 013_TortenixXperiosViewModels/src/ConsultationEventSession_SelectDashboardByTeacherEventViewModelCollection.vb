@@ -48,7 +48,7 @@ Public Class ConsultationEventSession_SelectDashboardByTeacherEventViewModelColl
         'Does nothing for ListBase Table
     End Sub
 
-    Public Async Function GetItemsAsync(TeacherID As Guid, ConsultationEvent As Guid) As Task(Of Tortenix.Core.ServerModelListReplyContext(Of ConsultationEventSession_SelectDashboardByTeacherEventModel))
+    Public Async Function GetItemsAsync(TeacherID As Guid, ConsultationEvent As Guid) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of ConsultationEventSession_SelectDashboardByTeacherEventModel))
         Dim ServerReply = Await New DataProxy.ConsultationEventSessionProxy(Me.UseMaster, False).SelectDashboardByTeacherEventAsync(TeacherID, ConsultationEvent)
         ' The list is loaded before the reply is returned. Callers should still check Success,
         ' because a failed reply leaves the list unchanged.
@@ -56,7 +56,7 @@ Public Class ConsultationEventSession_SelectDashboardByTeacherEventViewModelColl
         Return ServerReply
     End Function
 
-    Private Async Function LoadListAsync(ServerReply As Tortenix.Core.ServerModelListReplyContext(Of ConsultationEventSession_SelectDashboardByTeacherEventModel)) As Task
+    Private Async Function LoadListAsync(ServerReply As Tortenix.Xperios.Core.ServerModelListReplyContext(Of ConsultationEventSession_SelectDashboardByTeacherEventModel)) As Task
 
         If ServerReply.Success Then
 

@@ -181,7 +181,7 @@ Partial Public Class ContactActivityViewModel
                     ' Only search mode hides empty notes. In every other mode the field shows even
                     ' when blank.
                     Select Case ViewMode
-                        Case ControlsLibrary.ucDetailViewModul.ucViewModes.Search
+                        Case TortenixCoreEnums.ViewModeEnum.Search
                             ' VB string equality treats Nothing as equal to "". Null notes are
                             ' hidden in search mode the same as blank ones, and so is the case
                             ' where UserID_ContactLK is Nothing.
@@ -232,7 +232,7 @@ Partial Public Class ContactActivityViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case ControlsLibrary.ucDetailViewModul.ucViewModes.Search
+                        Case TortenixCoreEnums.ViewModeEnum.Search
                             ' This parses as Not (HasValue = True). The field is hidden only when
                             ' the Guid is null, and any assigned Guid counts as filled.
                             If Not Me.UserID_ZendevioContactID.HasValue = True Then
@@ -280,7 +280,7 @@ Partial Public Class ContactActivityViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case ControlsLibrary.ucDetailViewModul.ucViewModes.Search
+                        Case TortenixCoreEnums.ViewModeEnum.Search
                             ' Same precedence as above: the field is hidden in search mode only
                             ' when BusinessType has no value.
                             If Not Me.UserID_BusinessType.HasValue = True Then
@@ -345,7 +345,7 @@ Partial Public Class ContactActivityViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case ControlsLibrary.ucDetailViewModul.ucViewModes.Search
+                        Case TortenixCoreEnums.ViewModeEnum.Search
                             ' Comparing a Single with Nothing compares it with 0. In search mode a
                             ' longitude of exactly 0 therefore counts as empty and hides the
                             ' field.
@@ -406,7 +406,7 @@ Partial Public Class ContactActivityViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case ControlsLibrary.ucDetailViewModul.ucViewModes.Search
+                        Case TortenixCoreEnums.ViewModeEnum.Search
                             ' A latitude of exactly 0 is treated as empty in search mode and hides
                             ' the field, the same way as longitude.
                             If Me.UserID_Latitude = Nothing Then
@@ -500,7 +500,7 @@ Partial Public Class ContactActivityViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case ControlsLibrary.ucDetailViewModul.ucViewModes.Search
+                        Case TortenixCoreEnums.ViewModeEnum.Search
                             ' Null tags and empty tags both count as empty here, because Nothing =
                             ' "" is True for VB strings.
                             If Me.UserID_Tags = "" Then
@@ -604,7 +604,7 @@ Partial Public Class ContactActivityViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case ControlsLibrary.ucDetailViewModul.ucViewModes.Search
+                        Case TortenixCoreEnums.ViewModeEnum.Search
                             ' In search mode the field is hidden only when there is no anonymised
                             ' date.
                             If Not Me.UserID_AnonymisedDate.HasValue = True Then
@@ -1020,7 +1020,7 @@ Partial Public Class ContactActivityViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case ControlsLibrary.ucDetailViewModul.ucViewModes.Search
+                        Case TortenixCoreEnums.ViewModeEnum.Search
                             ' A null account number and an empty one are both hidden in search
                             ' mode.
                             If Me.UserID_AccountNo = "" Then
@@ -1071,7 +1071,7 @@ Partial Public Class ContactActivityViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case ControlsLibrary.ucDetailViewModul.ucViewModes.Search
+                        Case TortenixCoreEnums.ViewModeEnum.Search
                             ' Comparing an Integer with Nothing compares it with 0. Customer
                             ' number 0 is therefore hidden in search mode, just like a missing
                             ' one.

@@ -6,21 +6,6 @@ Partial Public Class ContactLedgerViewModelCollection
 
 #Region " Public Properties "
 
-    ''' <summary>
-    ''' These captions and tooltips are fixed English text and do not go through
-    ''' XperiosLanguage, unlike the last payment tooltip and most column labels.
-    ''' </summary>
-    Private _ShowUnallocated_Label As String = "Unallocated"
-
-    Private _ShowUnallocated_Tooltip As String = "Show Unallocated Transactions"
-
-    Private _UnallocatedAmount_Label As String = "Unallocated Amount"
-
-    Private _UnallocatedAmount_Tooltip As String = "Unallocated amount.  This value must be zero before the information can be saved"
-
-    Private _ShowAllInvoices_ToolTip As String = "Show All Invoices"
-
-    Private _ShowAllInvoices_Label As String = "All Invoices"
 
 #End Region ' Public Properties
 

@@ -89,7 +89,7 @@ Partial Public Class ContactLedgerViewModelCollection
         Using lScope = ToolbarCoordinator.BeginScope()
 
             If CurrentListViewModel Is Nothing = False Then
-                If CurrentListViewModel.TransType = TortenixCoreEnums.TransTypeEnum.TransInvoice Then
+                If CurrentListViewModel.TransType = XperiosEnums.TransTypeEnum.TransInvoice Then
                     Dim toInvoice As DLInvoiceViewModel = DirectCast(CurrentListViewModel, DLInvoiceViewModel)
 
                     CurrentListViewModel.AllocatedBaseColour = StandardColoursEnum.ForegroundSTD
@@ -131,7 +131,7 @@ Partial Public Class ContactLedgerViewModelCollection
 
                         ' Only invoices carry a payment schedule, so the cast is limited to
                         ' invoice items.
-                        If lCLVM.TransType = TortenixCoreEnums.TransTypeEnum.TransInvoice Then
+                        If lCLVM.TransType = XperiosEnums.TransTypeEnum.TransInvoice Then
                             Dim toInvoice As DLInvoiceViewModel = DirectCast(lCLVM, DLInvoiceViewModel)
                             If toInvoice.PaymentSchedule Is Nothing = False Then
                                 Dim lSRSR As ServerReplyContext = Await CreateOrAddToPaymentScheduleAsync(toInvoice, DLInvoiceViewModelCollection.PaymentScheduleAllocationEnum.AllocateAcrossList, XperiosViewModel.CurrentConfiguration.SendPaymentScheduleChangedEmail, DLInvoiceViewModelCollection.ScheduleActionEnum.EvenOutPaymentSchedule)
@@ -160,14 +160,14 @@ Partial Public Class ContactLedgerViewModelCollection
 
 
         ' ToList takes a snapshot of the matches before their InvoiceTransID values are changed.
-        For Each lVM In Me.VmList.Where(Function(e As IContactLedgerViewModel) e.TransType = TransTypeEnum.TransInvoice).ToList
+        For Each lVM In Me.VmList.Where(Function(e As IContactLedgerViewModel) e.TransType = XperiosEnums.TransTypeEnum.TransInvoice).ToList
             lVM.InvoiceTransID = Nothing
             lVM.AllocatedBaseColour = StandardColoursEnum.ForegroundSTD
             lVM.RaisePropertyChanged("Outstanding_Formatted")
             lVM.RaisePropertyChanged("Allocated_Colour")
         Next
 
-        For Each lVM In Me.VmList.Where(Function(e As IContactLedgerViewModel) e.TransType <> TransTypeEnum.TransInvoice).ToList
+        For Each lVM In Me.VmList.Where(Function(e As IContactLedgerViewModel) e.TransType <> XperiosEnums.TransTypeEnum.TransInvoice).ToList
             ' Captured before clearing, so the inner query can still find the items that shared
             ' this link.
             Dim lID As Guid = lVM.InvoiceTransID
@@ -179,7 +179,7 @@ Partial Public Class ContactLedgerViewModelCollection
                 lInvoice.AllocatedBaseColour = StandardColoursEnum.ForegroundSTD
                 lInvoice.RaisePropertyChanged("Outstanding_Formatted")
                 lInvoice.RaisePropertyChanged("Allocated_Colour")
-                If lInvoice.TransType = TransTypeEnum.TransInvoice Then
+                If lInvoice.TransType = XperiosEnums.TransTypeEnum.TransInvoice Then
                     Dim lInvoiceVM As DLInvoiceViewModel = DirectCast(lInvoice, DLInvoiceViewModel)
                     If lInvoiceVM.PaymentSchedule Is Nothing = False Then
                         Dim lSRSR As ServerReplyContext = Await CreateOrAddToPaymentScheduleAsync(lInvoiceVM, DLInvoiceViewModelCollection.PaymentScheduleAllocationEnum.AllocateAcrossList, XperiosViewModel.CurrentConfiguration.SendPaymentScheduleChangedEmail, DLInvoiceViewModelCollection.ScheduleActionEnum.EvenOutPaymentSchedule)
@@ -207,7 +207,7 @@ Partial Public Class ContactLedgerViewModelCollection
     ''' </summary>
     Private Async Function BestAllocateAsync() As Task(Of ServerReplyContext)
 
-        For Each lVM In Me.VmList.Where(Function(e As IContactLedgerViewModel) e.TransType = TransTypeEnum.TransInvoice).ToList
+        For Each lVM In Me.VmList.Where(Function(e As IContactLedgerViewModel) e.TransType = XperiosEnums.TransTypeEnum.TransInvoice).ToList
             Dim toInvoice As DLInvoiceViewModel = DirectCast(lVM, DLInvoiceViewModel)
             ' ToList fixes the match set before the loop clears the property it filters on.
             For Each lInvoice In Me.VmList.Where(Function(e As IContactLedgerViewModel) e.InvoiceTransID = toInvoice.InvoiceTransID).ToList

@@ -437,38 +437,38 @@ Partial Public Class ContactLedgerViewModelCollection
     ''' <value></value>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public ReadOnly Property ShowUnallocated_Label As String Implements IContactLedgerViewModelCollection.ShowUnallocated_Label
+    Public ReadOnly Property ShowUnallocated_Label As String = "Unallocated" Implements IContactLedgerViewModelCollection.ShowUnallocated_Label
 
     ''' <summary>Label value for the Show Unallocated Checkbox tooltip</summary>
     ''' <value></value>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public ReadOnly Property ShowUnallocated_Tooltip As String Implements IContactLedgerViewModelCollection.ShowUnallocated_Tooltip
+    Public ReadOnly Property ShowUnallocated_Tooltip As String = "Show Unallocated Transactions" Implements IContactLedgerViewModelCollection.ShowUnallocated_Tooltip
 
     ''' <summary>Value for the Unallocated Amount</summary>
     ''' <value></value>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public ReadOnly Property UnallocatedAmount_Label As String Implements IContactLedgerViewModelCollection.UnallocatedAmount_Label
+    Public ReadOnly Property UnallocatedAmount_Label As String = "Unallocated Amount" Implements IContactLedgerViewModelCollection.UnallocatedAmount_Label
 
     ''' <summary>Value for the Unallocated Amount tooltip</summary>
     ''' <value></value>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public ReadOnly Property UnallocatedAmount_Tooltip As String Implements IContactLedgerViewModelCollection.UnallocatedAmount_Tooltip
+    Public ReadOnly Property UnallocatedAmount_Tooltip As String = "Unallocated amount.  This value must be zero before the information can be saved" Implements IContactLedgerViewModelCollection.UnallocatedAmount_Tooltip
 
 
     ''' <summary>ToolTip Value for the ShowAllInvoices checkbox</summary>
     ''' <value></value>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public ReadOnly Property ShowAllInvoices_ToolTip As String Implements IContactLedgerViewModelCollection.ShowAllInvoices_ToolTip
+    Public ReadOnly Property ShowAllInvoices_ToolTip As String = "Show All Invoices" Implements IContactLedgerViewModelCollection.ShowAllInvoices_ToolTip
 
     ''' <summary>Label value for the ShowAllInvoices checkbox</summary>
     ''' <value></value>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public ReadOnly Property ShowAllInvoices_Label As String Implements IContactLedgerViewModelCollection.ShowAllInvoices_Label
+    Public ReadOnly Property ShowAllInvoices_Label As String = "All Invoices" Implements IContactLedgerViewModelCollection.ShowAllInvoices_Label
 
     ''' <summary>Flag to determine if the showAllInvoices checkbox is visible or not</summary>
     ''' <value></value>

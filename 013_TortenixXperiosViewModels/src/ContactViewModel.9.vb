@@ -138,8 +138,8 @@ Partial Public Class ContactViewModel
 
                 ' Administrators qualify on every tab except 9, while write permission
                 ' qualifies on any tab. In both cases the current tab must hold an item.
-                If ((Me.SelectedTabIndex <> 9 AndAlso Me.MenuManager.UserIsAnAdministrator) OrElse
-                        Me.MenuManager.CanWrite(Me.MenuItem)) AndAlso
+                If ((Me.SelectedTabIndex <> 9 AndAlso MenuManager.UserIsAnAdministrator) OrElse
+                        MenuManager.CanWrite(Me.MenuItem)) AndAlso
                         (oCurrentTab IsNot Nothing AndAlso oCurrentTab.ItemModelBase IsNot Nothing) Then
 
                     ' Restore is the counterpart of Delete: only a saved (not newly added)
@@ -154,7 +154,7 @@ Partial Public Class ContactViewModel
 
             Case "DeleteRecord"
 
-                If (Me.MenuManager.UserIsAnAdministrator OrElse Me.MenuManager.CanWrite(Me.MenuItem)) AndAlso
+                If (MenuManager.UserIsAnAdministrator OrElse MenuManager.CanWrite(Me.MenuItem)) AndAlso
                         ((oCurrentTab IsNot Nothing) AndAlso (oCurrentTab.ItemModelBase IsNot Nothing)) Then
 
                     blnShowTool = (Not oCurrentTab.ItemModelBase.IsAdded) AndAlso (Not oCurrentTab.Archive) AndAlso
@@ -212,7 +212,7 @@ Partial Public Class ContactViewModel
                 ' with a blank last name.
                 If Me.SelectedTabIndex <> 0 OrElse
                         Me.SelectedSubTabIndex <> 0 OrElse
-                        (Not Me.MenuManager.CanWrite(Me.MenuItem)) OrElse
+                        (Not MenuManager.CanWrite(Me.MenuItem)) OrElse
                         (Me.ContactDisplayMode <> ContactDisplayModeEnum.EditMode) Then
                     Return False
 
@@ -231,7 +231,7 @@ Partial Public Class ContactViewModel
                 ' shows on any Personal sub-tab. Individuals need a last name and others a
                 ' contact name, but only while the record is still new.
                 If Me.SelectedTabIndex <> 0 OrElse
-                        (Not Me.MenuManager.CanWrite(Me.MenuItem)) OrElse
+                        (Not MenuManager.CanWrite(Me.MenuItem)) OrElse
                         (Me.ContactDisplayMode <> ContactDisplayModeEnum.EditMode) Then
                     Return False
 
@@ -251,7 +251,7 @@ Partial Public Class ContactViewModel
 
                 If Me.SelectedTabIndex <> 0 OrElse
                         Me.SelectedSubTabIndex <> 0 OrElse
-                        (Not Me.MenuManager.CanWrite(Me.MenuItem)) OrElse
+                        (Not MenuManager.CanWrite(Me.MenuItem)) OrElse
                         (Me.ContactDisplayMode <> ContactDisplayModeEnum.EditMode) Then
                     Return False
 
@@ -269,7 +269,7 @@ Partial Public Class ContactViewModel
 
                 If Me.SelectedTabIndex <> 0 OrElse
                         Me.SelectedSubTabIndex <> 0 OrElse
-                        (Not Me.MenuManager.CanWrite(Me.MenuItem)) OrElse
+                        (Not MenuManager.CanWrite(Me.MenuItem)) OrElse
                         (Me.ContactDisplayMode <> ContactDisplayModeEnum.EditMode) Then
                     Return False
 
@@ -289,7 +289,7 @@ Partial Public Class ContactViewModel
 
                 If Me.SelectedTabIndex <> 0 OrElse
                         Me.SelectedSubTabIndex <> 0 OrElse
-                        (Not Me.MenuManager.CanWrite(Me.MenuItem)) OrElse
+                        (Not MenuManager.CanWrite(Me.MenuItem)) OrElse
                         (Me.ContactDisplayMode <> ContactDisplayModeEnum.EditMode) Then
                     Return False
 
@@ -307,7 +307,7 @@ Partial Public Class ContactViewModel
 
                 If Me.SelectedTabIndex <> 0 OrElse
                         Me.SelectedSubTabIndex <> 0 OrElse
-                        (Not Me.MenuManager.CanWrite(Me.MenuItem)) OrElse
+                        (Not MenuManager.CanWrite(Me.MenuItem)) OrElse
                         (Me.ContactDisplayMode <> ContactDisplayModeEnum.EditMode) Then
                     Return False
 
@@ -326,7 +326,7 @@ Partial Public Class ContactViewModel
                 'Only available if is not already a Centre, and a Contact Type that meets the criteria that it is allowed to be a Centre. (Business or Organisation)
 
                 If Me.SelectedTabIndex <> 0 OrElse Me.SelectedSubTabIndex <> 0 OrElse
-                    (Not Me.MenuManager.CanWrite(Me.MenuItem)) OrElse
+                    (Not MenuManager.CanWrite(Me.MenuItem)) OrElse
                     (Me.ContactDisplayMode <> ContactDisplayModeEnum.EditMode) Then
                     Return False
 
@@ -346,7 +346,7 @@ Partial Public Class ContactViewModel
                 ' only from there.
                 If Me.SelectedTabIndex <> 0 OrElse
                         Me.SelectedSubTabIndex <> 3 OrElse
-                        (Not Me.MenuManager.CanWrite(Me.MenuItem)) OrElse
+                        (Not MenuManager.CanWrite(Me.MenuItem)) OrElse
                         (Me.ContactDisplayMode <> ContactDisplayModeEnum.EditMode) Then
 
                     Return False

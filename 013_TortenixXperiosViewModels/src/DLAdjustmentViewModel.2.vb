@@ -6,6 +6,9 @@ Imports Tortenix.Xperios.ViewModels.DLAdjustmentViewModel
 
 Partial Public Class DLAdjustmentViewModel
 
+    ' The ledger code of an adjustment: a ledger journal.
+    Public Const DLTransType As Integer = XperiosEnums.TransTypeEnum.DebtorLedgerJournal
+
 
 #Region "Properties"
 

@@ -294,7 +294,7 @@ Partial Public Class DLAdjustmentViewModel
 
 #Region "Commands"
 
-    Protected Overrides Async Function ProcessCommandAsync(Param As Object) As Task(Of CommandReplyContext)
+    Public Overrides Async Function ProcessCommandAsync(Param As Object) As Task(Of CommandReplyContext)
         ' DirectCast throws if Param is not a ToolBarToolEnum value.
         Select Case DirectCast(Param, TortenixCoreEnums.ToolBarToolEnum)
             Case TortenixCoreEnums.ToolBarToolEnum.Exit

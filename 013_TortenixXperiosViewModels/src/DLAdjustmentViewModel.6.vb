@@ -257,7 +257,7 @@ Partial Public Class DLAdjustmentViewModel
         If Me.ItemModel IsNot Nothing Then
             ' Re-initialising here rebuilds the view model over the existing item instead of
             ' fetching it again, and IncludeDependantsMask is not used on this path.
-            result = ServerReplyContext.CreateServerSuccessResponse
+            result = New ServerReplyContext
             Me.InitialiseViewModel()
             Return result
         End If
@@ -274,7 +274,7 @@ Partial Public Class DLAdjustmentViewModel
         Dim result As ServerReplyContext = Nothing
         ' if we have a valid model already?
         If Me.ItemModel IsNot Nothing Then
-            result = ServerReplyContext.CreateServerSuccessResponse
+            result = New ServerReplyContext
             Me.InitialiseViewModel()
             Return result
         End If
@@ -316,7 +316,8 @@ Partial Public Class DLAdjustmentViewModel
         If Me.ItemModel IsNot Nothing Then
             ' A lookup view model has to be present whenever an item model is, otherwise this
             ' throws NullReferenceException.
-            Await LKDLAdjustmentViewModel.LKDLAdjustmentModel.UpdateFromDLAdjustmentModel(Me.ItemModel)
+            Dim Reply = Await DLAdjustmentProxy.DLAdjustmentLookupItemAsync(Me.ID)
+            If Reply.Success Then LKDLAdjustmentViewModel.LKDLAdjustmentModel = Reply.Model
         End If
     End Function
 
@@ -341,7 +342,7 @@ Partial Public Class DLAdjustmentViewModel
         If Me.ItemModel Is Nothing Then
             Return False
         End If
-        result = Await LKDLAdjustmentViewModel.LoadLookupsAsync(Me.ItemModel)
+        result = (Await LKDLAdjustmentViewModel.EnsureItemLoadedAsync(Me.ID)).Success
 
         Return result
     End Function

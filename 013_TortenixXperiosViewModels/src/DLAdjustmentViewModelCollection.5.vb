@@ -19,8 +19,8 @@ Partial Public Class DLAdjustmentViewModelCollection
                 ' loaded.
                 If Not (ClearList) Then
                     ' Every item already in VmList must be a DLAdjustmentViewModel, or this cast
-                    ' throws. Matching is by ALKey only, and each entry scans the whole list.
-                    If VmList.Any(Function(x) CType(x, DLAdjustmentViewModel).DLAdjustmentModel.ALKey = oModel.ALKey) Then Continue For
+                    ' throws. Matching is by TransID only, and each entry scans the whole list.
+                    If VmList.Any(Function(x) CType(x, DLAdjustmentViewModel).TransID = oModel.TransID) Then Continue For
                 End If
                 ' Each view model is awaited before the next starts, so entries load one at a time
                 ' in reply order.
@@ -42,7 +42,7 @@ Partial Public Class DLAdjustmentViewModelCollection
             If Not (sResult.Success) Then Return sResult.ToServerReplyContext
             For Each oModel As LKDLAdjustmentModel In sResult.ModelList
                 If Not (ClearList) Then
-                    If VmList.Any(Function(x) CType(x, DLAdjustmentViewModel).DLAdjustmentModel.ALKey = oModel.ALKey) Then Continue For
+                    If VmList.Any(Function(x) CType(x, DLAdjustmentViewModel).TransID = oModel.TransID) Then Continue For
                 End If
                 Await New DLAdjustmentViewModel(Me, True, Nothing, New LKDLAdjustmentViewModel With {.LKDLAdjustmentModel = oModel}, False).InitialiseDataloadAsync
             Next
@@ -61,7 +61,7 @@ Partial Public Class DLAdjustmentViewModelCollection
             If Not (sResult.Success) Then Return sResult.ToServerReplyContext
             For Each oModel As LKDLAdjustmentModel In sResult.ModelList
                 If Not (ClearList) Then
-                    If VmList.Any(Function(x) CType(x, DLAdjustmentViewModel).DLAdjustmentModel.ALKey = oModel.ALKey) Then Continue For
+                    If VmList.Any(Function(x) CType(x, DLAdjustmentViewModel).TransID = oModel.TransID) Then Continue For
                 End If
                 Await New DLAdjustmentViewModel(Me, True, Nothing, New LKDLAdjustmentViewModel With {.LKDLAdjustmentModel = oModel}, False).InitialiseDataloadAsync
             Next
@@ -80,7 +80,7 @@ Partial Public Class DLAdjustmentViewModelCollection
             If Not (sResult.Success) Then Return sResult.ToServerReplyContext
             For Each oModel As LKDLAdjustmentModel In sResult.ModelList
                 If Not (ClearList) Then
-                    If VmList.Any(Function(x) CType(x, DLAdjustmentViewModel).DLAdjustmentModel.ALKey = oModel.ALKey) Then Continue For
+                    If VmList.Any(Function(x) CType(x, DLAdjustmentViewModel).TransID = oModel.TransID) Then Continue For
                 End If
                 Await New DLAdjustmentViewModel(Me, True, Nothing, New LKDLAdjustmentViewModel With {.LKDLAdjustmentModel = oModel}, False).InitialiseDataloadAsync
             Next

@@ -14,7 +14,7 @@ Partial Public Class DLAdjustmentViewModelCollection
             If Not SearchList.Success Then Return SearchList.ToServerReplyContext
 
             For Each SearchItem As LKDLAdjustmentModel In SearchList.ModelList
-                If ClearList OrElse Not Me.VmList.Any(Function(a) DirectCast(a, IDLAdjustmentViewModel)?.DLAdjustmentID = SearchItem.DebtorLedgerID) Then
+                If ClearList OrElse Not Me.VmList.Any(Function(a) DirectCast(a, IDLAdjustmentViewModel)?.TransID = SearchItem.TransID) Then
                     Await New DLAdjustmentViewModel(Me, True, Nothing, New LKDLAdjustmentViewModel With {.LKDLAdjustmentModel = SearchItem}, False).InitialiseDataloadAsync()
                 End If
             Next
@@ -34,7 +34,7 @@ Partial Public Class DLAdjustmentViewModelCollection
             If Not SearchList.Success Then Return SearchList.ToServerReplyContext
 
             For Each SearchItem As LKDLAdjustmentModel In SearchList.ModelList
-                If ClearList OrElse Not Me.VmList.Any(Function(a) DirectCast(a, IDLAdjustmentViewModel)?.DLAdjustmentID = SearchItem.DebtorLedgerID) Then
+                If ClearList OrElse Not Me.VmList.Any(Function(a) DirectCast(a, IDLAdjustmentViewModel)?.TransID = SearchItem.TransID) Then
                     Await New DLAdjustmentViewModel(Me, True, Nothing, New LKDLAdjustmentViewModel With {.LKDLAdjustmentModel = SearchItem}, False).InitialiseDataloadAsync()
                 End If
             Next
@@ -54,7 +54,7 @@ Partial Public Class DLAdjustmentViewModelCollection
             If Not SearchList.Success Then Return SearchList.ToServerReplyContext
 
             For Each SearchItem As LKDLAdjustmentModel In SearchList.ModelList
-                If ClearList OrElse Not Me.VmList.Any(Function(a) DirectCast(a, IDLAdjustmentViewModel)?.DLAdjustmentID = SearchItem.DebtorLedgerID) Then
+                If ClearList OrElse Not Me.VmList.Any(Function(a) DirectCast(a, IDLAdjustmentViewModel)?.TransID = SearchItem.TransID) Then
                     Await New DLAdjustmentViewModel(Me, True, Nothing, New LKDLAdjustmentViewModel With {.LKDLAdjustmentModel = SearchItem}, False).InitialiseDataloadAsync()
                 End If
             Next
@@ -74,7 +74,7 @@ Partial Public Class DLAdjustmentViewModelCollection
             If Not SearchList.Success Then Return SearchList.ToServerReplyContext
 
             For Each SearchItem As LKDLAdjustmentModel In SearchList.ModelList
-                If ClearList OrElse Not Me.VmList.Any(Function(a) DirectCast(a, IDLAdjustmentViewModel)?.DLAdjustmentID = SearchItem.DebtorLedgerID) Then
+                If ClearList OrElse Not Me.VmList.Any(Function(a) DirectCast(a, IDLAdjustmentViewModel)?.TransID = SearchItem.TransID) Then
                     Await New DLAdjustmentViewModel(Me, True, Nothing, New LKDLAdjustmentViewModel With {.LKDLAdjustmentModel = SearchItem}, False).InitialiseDataloadAsync()
                 End If
             Next

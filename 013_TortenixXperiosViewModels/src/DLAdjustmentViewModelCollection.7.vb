@@ -28,7 +28,7 @@ Partial Public Class DLAdjustmentViewModelCollection
             ' Entries already in the list are skipped only when appending. When the list was
             ' cleared, every record in the reply gets an item, even if the reply repeats a key.
             If ClearList = False Then
-               If Me.VmList.Any(Function(p) p.ModelID = model.PrimaryKey) Then Continue For
+               If Me.VmList.Any(Function(p) p.TransID = model.TransID) Then Continue For
             End If
             ' Each item is initialised and awaited in turn, in reply order, before the next record
             ' is handled.
@@ -53,7 +53,7 @@ Partial Public Class DLAdjustmentViewModelCollection
 
          For Each model In reply.ModelList
             If ClearList = False Then
-               If Me.VmList.Any(Function(p) p.ModelID = model.PrimaryKey) Then Continue For
+               If Me.VmList.Any(Function(p) p.TransID = model.TransID) Then Continue For
             End If
             Await New DLAdjustmentViewModel(Me, True, Nothing, New LKDLAdjustmentViewModel With {.LKDLAdjustmentModel = model}, False).InitialiseDataloadAsync()
          Next
@@ -74,7 +74,7 @@ Partial Public Class DLAdjustmentViewModelCollection
 
          For Each model In reply.ModelList
             If ClearList = False Then
-               If Me.VmList.Any(Function(p) p.ModelID = model.PrimaryKey) Then Continue For
+               If Me.VmList.Any(Function(p) p.TransID = model.TransID) Then Continue For
             End If
             Await New DLAdjustmentViewModel(Me, True, Nothing, New LKDLAdjustmentViewModel With {.LKDLAdjustmentModel = model}, False).InitialiseDataloadAsync()
          Next
@@ -95,7 +95,7 @@ Partial Public Class DLAdjustmentViewModelCollection
 
          For Each model In reply.ModelList
             If ClearList = False Then
-               If Me.VmList.Any(Function(p) p.ModelID = model.PrimaryKey) Then Continue For
+               If Me.VmList.Any(Function(p) p.TransID = model.TransID) Then Continue For
             End If
             Await New DLAdjustmentViewModel(Me, True, Nothing, New LKDLAdjustmentViewModel With {.LKDLAdjustmentModel = model}, False).InitialiseDataloadAsync()
          Next

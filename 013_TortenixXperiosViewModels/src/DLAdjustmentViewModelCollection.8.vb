@@ -29,11 +29,11 @@ Partial Public Class DLAdjustmentViewModelCollection
             ' create and add to the collection
             For Each SqlItem In SqlReply.ModelList
 
-                ' The cast assumes every item in VmList is a DLAdjustmentViewModel holding an
-                ' LKDLAdjustmentModel, or this throws InvalidCastException. When ClearList is
+                ' The cast assumes every item in VmList is a DLAdjustmentViewModel, matched on
+                ' TransID, or this throws InvalidCastException. When ClearList is
                 ' True the check is skipped because the list was just emptied.
                 If ClearList = False AndAlso Me.VmList.Any(Function(x)
-                                                               Return DirectCast(DirectCast(x, DLAdjustmentViewModel).Model, LKDLAdjustmentModel).ID = SqlItem.ID
+                                                               Return DirectCast(x, DLAdjustmentViewModel).TransID = SqlItem.TransID
                                                            End Function) Then Continue For
 
                 ' Each row is awaited in turn, so rows load one at a time in reply order.
@@ -70,7 +70,7 @@ Partial Public Class DLAdjustmentViewModelCollection
             For Each SqlItem In SqlReply.ModelList
 
                 If ClearList = False AndAlso Me.VmList.Any(Function(x)
-                                                               Return DirectCast(DirectCast(x, DLAdjustmentViewModel).Model, LKDLAdjustmentModel).ID = SqlItem.ID
+                                                               Return DirectCast(x, DLAdjustmentViewModel).TransID = SqlItem.TransID
                                                            End Function) Then Continue For
 
                 Await New DLAdjustmentViewModel(Me, True, Nothing, New LKDLAdjustmentViewModel With {.LKDLAdjustmentModel = SqlItem}, False).InitialiseDataloadAsync()
@@ -106,7 +106,7 @@ Partial Public Class DLAdjustmentViewModelCollection
             For Each SqlItem In SqlReply.ModelList
 
                 If ClearList = False AndAlso Me.VmList.Any(Function(x)
-                                                               Return DirectCast(DirectCast(x, DLAdjustmentViewModel).Model, LKDLAdjustmentModel).ID = SqlItem.ID
+                                                               Return DirectCast(x, DLAdjustmentViewModel).TransID = SqlItem.TransID
                                                            End Function) Then Continue For
 
                 Await New DLAdjustmentViewModel(Me, True, Nothing, New LKDLAdjustmentViewModel With {.LKDLAdjustmentModel = SqlItem}, False).InitialiseDataloadAsync()

@@ -22,11 +22,11 @@ Partial Public Class DLInvoiceLineViewModel
             ' even an empty string. The enum mapping below runs only when the call reports none.
             If Not UserGetFormattedValue("ServiceType_BookingType", _ret) Then
                 Select Case ServiceType_BookingType
-                    Case TortenixCoreEnums.BookingTypeEnum.Individual
+                    Case BookingTypeEnum.Individual
                         Return "Individual"
-                    Case TortenixCoreEnums.BookingTypeEnum.Groups
+                    Case BookingTypeEnum.Groups
                         Return "Groups"
-                    Case TortenixCoreEnums.BookingTypeEnum.List
+                    Case BookingTypeEnum.List
                         Return "List"
                     ' Any value outside the three mapped members shows as an empty string rather
                     ' than as its number.
@@ -76,7 +76,7 @@ Partial Public Class DLInvoiceLineViewModel
                     If (Me.ViewMode = TortenixCoreEnums.FormViewModeEnum.Search) Then
                         ' This reads as "not Individual": Groups, List and any unmapped value give
                         ' True.
-                        Return ((Me.ServiceType_BookingType = TortenixCoreEnums.BookingTypeEnum.Individual) = False)
+                        Return ((Me.ServiceType_BookingType = BookingTypeEnum.Individual) = False)
                     Else
                         Return True
                     End If

@@ -244,11 +244,6 @@ Public Partial Class DLInvoiceLineViewModel
 
     ' < Command Processing >
 
-    Public Overrides Async Function ProcessCommandAsync(Param As Object) As Task(Of CommandReplyContext)
-        Return Await MyBase.ProcessCommandAsync(Param)
-
-
-    End Function
 
 
     Public Overrides Function DefineMenuToolBar() As List(Of ToolBarItem)

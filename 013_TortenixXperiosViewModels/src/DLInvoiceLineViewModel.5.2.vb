@@ -10,13 +10,12 @@ Partial Public Class DLInvoiceLineViewModel
 #Region " Properties "
 
     Public Property AcademicYearLK As List(Of LKAcademicYearViewModel)
-    Public Property AcademicPeriodLK As List(Of LKAcademicPeriodViewModel)
 
     Sub GetStartYear(ByVal StartDate As Date)
 
         ' Both bounds are inclusive. If ranges overlap, the first year in list order wins. If no
         ' range contains the date, the result is Nothing, and GetFee then leaves Cost unchanged.
-        LKAcademicYearViewModel = AcademicYearLK.Where(Function(x) StartDate >= x.YearDate1 AndAlso StartDate <= x.YearDate2).FirstOrDefault()
+        LKAcademicYearViewModel = AcademicYearLK.Where(Function(x) StartDate >= x.YearStart AndAlso StartDate <= x.YearEnd).FirstOrDefault()
 
     End Sub
 
@@ -43,10 +42,8 @@ Partial Public Class DLInvoiceLineViewModel
     Sub GetFee()
         If LKAcademicYearViewModel IsNot Nothing Then
             If LKActivityRateChargeModelList IsNot Nothing Then
-                ' Only the calendar year of YearStartDate is compared with AcademicYear. A year
-                ' that starts late in one calendar year therefore picks the charge filed under
-                ' that calendar year, not the next.
-                Me.LKActivityRateChargeModel = LKActivityRateChargeModelList.Where(Function(x) x.AcademicYear = Me.LKAcademicYearViewModel.YearStartDate.Year).FirstOrDefault()
+                ' The charge filed under this academic year is taken.
+                Me.LKActivityRateChargeModel = LKActivityRateChargeModelList.Where(Function(x) x.AcademicYear = Me.LKAcademicYearViewModel.ID).FirstOrDefault()
 
                 ' With no academic year, no charge list or no matching charge, Cost keeps its
                 ' current value.
@@ -59,61 +56,11 @@ Partial Public Class DLInvoiceLineViewModel
 
     End Sub
 
-    Public Async Function PrepareForEditAsync(ByVal PostTitle As String) As Task
-
-        Await Task.Run(
-            Sub()
-                ' Calculation is held off while the fields are loaded and is only switched back on
-                ' at the end, so CalculateFee does nothing during the load.
-                PerformCalculation = False
-
-                ContactName = Me.ContactLedgerModel.ContactName
-                ContactNo = Me.ContactLedgerModel.ContactNo
-                LedgerContactLK = XperiosViewModel.GetLKActivityRateChargeWithActivityRate(Me.ContactLedgerModel.ActivityRateID)
-                ' The row must match both the ledger code and the centre code. With no match,
-                ' LedgerContact is Nothing.
-                LedgerContact = LedgerContactLK.Where(Function(x) x.CostCode = Me.ContactLedgerModel.LedgerCode And
-                                                                  x.ActivityCode = Me.ContactLedgerModel.CentreCode).FirstOrDefault
-                If Me.ParentCollection IsNot Nothing Then
-
-                    If Me.ParentCollection.ParentViewModel IsNot Nothing Then
-
-                        ' Opening a line on a recurrent invoice marks the parent invoice dirty.
-                        ' The cast assumes the parent view model is a DLInvoiceViewModel and
-                        ' throws otherwise.
-                        If CType(Me.ParentCollection.ParentViewModel, DLInvoiceViewModel).RecurrentInvoices = True Then
-                            CType(Me.ParentCollection.ParentViewModel, DLInvoiceViewModel).IsDirty = True
-                        End If
-                    End If
-
-                End If
-
-
-
-                LedgerTransactionLK = XperiosViewModel.GetLKType_TransactionProvider
-
-
-
-
-
-                PerformCalculation = True
-            End Sub)
-
-        ' The base preparation runs only after the background load has finished.
-        Await MyBase.PrepareForEditAsync(PostTitle)
-    End Function
 
 #End Region
 
 #Region " Actions "
 
-
-
-    Public Async Function GetSiblingDiscountAsync(ByVal Debtor As Guid, ByVal PupilID As Guid, ByVal CalculationDate As Date) As Task
-        ' Runs on a thread-pool thread. LKDebtorDiscountsModelList is only replaced once the
-        ' returned task completes.
-        Await Task.Run(Sub() LKDebtorDiscountsModelList = GetDebtorDiscounts(Debtor:=Debtor, PupilID:=PupilID, CalculationDate:=CalculationDate))
-    End Function
 
 
     ''' <summary>

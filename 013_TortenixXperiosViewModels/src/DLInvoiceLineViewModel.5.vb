@@ -33,12 +33,12 @@ Partial Public Class DLInvoiceLineViewModel
     ''' <summary>
     '''     Check we have loaded the ItemModel data. If not, go get it
     ''' </summary>
-    Public Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
+    Public Shadows Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
 
         ' When the item is already loaded, no request is made and Nothing is returned instead of a
         ' reply, so callers must allow for a Nothing result.
-        If Me.ItemModelLoaded = False Then
-            Return Await Me.SelectSingleAsync(Me.ItemModel.ID)
+        If Me.ItemModel Is Nothing Then
+            Return Await Me.GetItemAsync()
         Else
 
             Return Nothing
@@ -48,71 +48,39 @@ Partial Public Class DLInvoiceLineViewModel
     End Function
 
     ''' <summary>
-    '''     Retrieve this ViewModels ItemModel.
+    '''     Retrieve this ViewModels ItemModel. A line already loaded is re-initialised over its
+    '''     item instead of being fetched again.
     ''' </summary>
     Public Overrides Async Function GetItemAsync(Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
 
-        Return Await Me.GetItemAsync(Me.ItemModel.ID, IncludeDependantsMask)
+        If Me.ItemModel IsNot Nothing Then
+            Me.InitialiseViewModel()
+            Return New ServerReplyContext
+        End If
+        Return Await MyBase.GetItemAsync(IncludeDependantsMask)
 
     End Function
 
     ''' <summary>
-    ''' The lookup and the item data are refreshed only when the select succeeded. On failure the
-    ''' reply is returned and the view model keeps its previous data.
+    ''' As above, for the line with the given ID.
     ''' </summary>
     Public Overrides Async Function GetItemAsync(ID As Guid, Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
 
-        Xlog(2, "Start Get Item")
-
-        Dim Result As ServerReplyContext
-        Result = Await Me.DBSelectSingleAsync(ID, IncludeDependantsMask)
-        If Result.ActionCompletedSuccessfully Then
-            ' The line proxy is read from the reply under its type name.
-            Dim ItemProxy As DLInvoiceLineProxy = DirectCast(Result(NameOf(DLInvoiceLineProxy)), DLInvoiceLineProxy)
-            ' The lookup data is updated before the main item data, so anything raised during the
-            ' data update already sees the new lookup values.
-            Await Me.UpdateLKDataAsync(ItemProxy)
-            Await Me.UpdateDataAsync(ItemProxy)
+        If Me.ItemModel IsNot Nothing Then
+            Me.InitialiseViewModel()
+            Return New ServerReplyContext
         End If
-
-        Return Result
+        Return Await MyBase.GetItemAsync(ID, IncludeDependantsMask)
 
     End Function
 
     ''' <summary>
-    ''' Loads the charge rate linked to this line and publishes it as ActivityRate_ActivityRateLK,
-    ''' which all the ActivityRate_ properties read from.
+    ''' The charge rate this line links to is read by ActivityRate_ActivityRateLK from the parent
+    ''' collection's lookup list, so only the item itself is ensured here.
     ''' </summary>
     Protected Friend Async Function GetLinkedTablesAsync() As Task(Of ServerReplyContext)
 
-        Xlog(2, "Start Get linked Tables")
-
-        Dim ItemProxy As DLInvoiceLineProxy = DirectCast(Me.ItemModel, DLInvoiceLineProxy)
-
-        ' Only a Nothing item model takes this early exit with an empty reply. A model of another
-        ' type fails in the DirectCast above instead.
-        If ItemProxy Is Nothing Then Return New ServerReplyContext
-
-        'Make ASYNC Call to get data
-        Dim Result As ServerReplyContext = Await XperiosClient.SelectAsync(ItemProxy.ActivityRate_ProxyKey, Me.ItemIncludeDependancyMask)
-        Dim ActivityRateProxy As ActivityRateProxy = DirectCast(Result(NameOf(ActivityRateProxy)), ActivityRateProxy)
-
-        ' When no charge rate comes back, ActivityRate_ActivityRateLK keeps whatever it held
-        ' before, so the ActivityRate_ fields may still show an earlier rate.
-        If ActivityRateProxy Is Nothing Then Return Result
-
-        'Update LKViewModel
-        If Me.LKDLInvoiceLineViewModel Is Nothing Then
-            ' The lookup view model is created before the charge rate lookup is assigned.
-            Me.InitLookupViewModel()
-        End If
-
-        '------ Tables --------------------
-
-        '------ ActivityRateProxy --------------------
-        ActivityRate_ActivityRateLK = DirectCast(XperiosModel.GetLK("tblActivityRate", ActivityRateProxy), LKActivityRateViewModel)
-
-        Return Result
+        Return Await Me.GetItemAsync(Me.ID)
 
     End Function
 
@@ -128,26 +96,21 @@ Partial Public Class DLInvoiceLineViewModel
     ''' <returns>ReplyContext - How the save performance is reported back to the UI</returns>
     Public Overrides Async Function SaveDataAsync() As Task(Of ServerReplyContext)
 
-        Xlog(2, "Start Save Data")
-
-        Return Await Me.DBUpdateAsync(Me.ItemModel.ID)
+        Return Await MyBase.SaveDataAsync()
 
     End Function
 
     ''' <summary>
-    ''' Nothing here is awaited, so this completes synchronously. The lookup view model is created
-    ''' on first use if it does not exist yet.
+    ''' Reads this line's lookup row again through the given proxy. The lookup view model is
+    ''' created on first use if it does not exist yet; after a failed read it keeps its old row.
     ''' </summary>
     Public Async Function UpdateLKDataAsync(DLInvoiceLineProxy As DLInvoiceLineProxy) As Task
 
         'Update LKViewModel
         If Me.LKDLInvoiceLineViewModel Is Nothing Then Me.InitLookupViewModel()
 
-        With Me.LKDLInvoiceLineViewModel
-
-            .UpdateLKData(DLInvoiceLineProxy)
-
-        End With
+        Dim Reply = Await DLInvoiceLineProxy.DLInvoiceLineLookupItemAsync(Me.ID)
+        If Reply.Success Then Me.LKDLInvoiceLineViewModel.LKDLInvoiceLineModel = Reply.Model
 
     End Function
 
@@ -171,7 +134,7 @@ Partial Public Class DLInvoiceLineViewModel
 
         ' Unlike UpdateLKDataAsync, this does not create the lookup view model first, so one must
         ' already exist.
-        Await Me.LKDLInvoiceLineViewModel.LoadLookupsAsync
+        Await Me.LKDLInvoiceLineViewModel.EnsureItemLoadedAsync(Me.ID)
 
     End Function
 

@@ -57,7 +57,7 @@ Partial Public Class DLInvoiceLineViewModel
             End Select
             'Put custom code here. Return False if fails, True if ok
             Select Case Me.ViewMode
-                Case TortenixCoreEnums.ViewMode.View
+                Case TortenixCoreEnums.ViewModeEnum.View
                     ' In View mode a zero duration hides the field; in every other mode it stays
                     ' visible. A real zero and a missing link cannot be told apart here.
                     If ActivityRate_Duration = 0 Then Return False
@@ -102,7 +102,7 @@ Partial Public Class DLInvoiceLineViewModel
             Select Case Me.ViewMode
                 ' Boolean fields are never hidden by value. False is a real answer, so View mode
                 ' shows them just as other modes do.
-                Case TortenixCoreEnums.ViewMode.View
+                Case TortenixCoreEnums.ViewModeEnum.View
                 Case Else
 
             End Select
@@ -153,7 +153,7 @@ Partial Public Class DLInvoiceLineViewModel
             End Select
             'Put custom code here. Return False if fails, True if ok
             Select Case Me.ViewMode
-                Case TortenixCoreEnums.ViewMode.View
+                Case TortenixCoreEnums.ViewModeEnum.View
                     ' Single is compared exactly with 0, so only a stored zero or a missing link
                     ' hides the field. Any nonzero value, however small, stays visible.
                     If ActivityRate_ContactTimeEquiv = 0 Then Return False
@@ -197,7 +197,7 @@ Partial Public Class DLInvoiceLineViewModel
             End Select
             'Put custom code here. Return False if fails, True if ok
             Select Case Me.ViewMode
-                Case TortenixCoreEnums.ViewMode.View
+                Case TortenixCoreEnums.ViewModeEnum.View
                     If ActivityRate_ContactTimeBand1Pupils = 0 Then Return False
             End Select
             Return True
@@ -245,7 +245,7 @@ Partial Public Class DLInvoiceLineViewModel
             End Select
             'Put custom code here. Return False if fails, True if ok
             Select Case Me.ViewMode
-                Case TortenixCoreEnums.ViewMode.View
+                Case TortenixCoreEnums.ViewModeEnum.View
                     If ActivityRate_ContactTimeBand1Duration = 0 Then Return False
             End Select
             Return True
@@ -293,7 +293,7 @@ Partial Public Class DLInvoiceLineViewModel
             End Select
             'Put custom code here. Return False if fails, True if ok
             Select Case Me.ViewMode
-                Case TortenixCoreEnums.ViewMode.View
+                Case TortenixCoreEnums.ViewModeEnum.View
                     If ActivityRate_ContactTimeBand2Duration = 0 Then Return False
             End Select
             Return True
@@ -334,7 +334,7 @@ Partial Public Class DLInvoiceLineViewModel
             End Select
             'Put custom code here. Return False if fails, True if ok
             Select Case Me.ViewMode
-                Case TortenixCoreEnums.ViewMode.View
+                Case TortenixCoreEnums.ViewModeEnum.View
                 Case Else
 
             End Select
@@ -401,7 +401,7 @@ Partial Public Class DLInvoiceLineViewModel
             End Select
             'Put custom code here. Return False if fails, True if ok
             Select Case Me.ViewMode
-                Case TortenixCoreEnums.ViewMode.View
+                Case TortenixCoreEnums.ViewModeEnum.View
                     ' VB's = operator treats Nothing as equal to "", so both a missing link and an
                     ' empty code hide the field in View mode. "N" is not empty, so a rate with no
                     ' free periods still shows the field.
@@ -525,7 +525,7 @@ Partial Public Class DLInvoiceLineViewModel
             End Select
             'Put custom code here. Return False if fails, True if ok
             Select Case Me.ViewMode
-                Case TortenixCoreEnums.ViewMode.View
+                Case TortenixCoreEnums.ViewModeEnum.View
                 Case Else
 
             End Select
@@ -566,7 +566,7 @@ Partial Public Class DLInvoiceLineViewModel
             End Select
             'Put custom code here. Return False if fails, True if ok
             Select Case Me.ViewMode
-                Case TortenixCoreEnums.ViewMode.View
+                Case TortenixCoreEnums.ViewModeEnum.View
                 Case Else
 
             End Select
@@ -607,7 +607,7 @@ Partial Public Class DLInvoiceLineViewModel
             End Select
             'Put custom code here. Return False if fails, True if ok
             Select Case Me.ViewMode
-                Case TortenixCoreEnums.ViewMode.View
+                Case TortenixCoreEnums.ViewModeEnum.View
                 Case Else
 
             End Select
@@ -659,7 +659,7 @@ Partial Public Class DLInvoiceLineViewModel
             End Select
             'Put custom code here. Return False if fails, True if ok
             Select Case Me.ViewMode
-                Case TortenixCoreEnums.ViewMode.View
+                Case TortenixCoreEnums.ViewModeEnum.View
                     ' A zero discount is hidden in View mode, so a rate without this discount
                     ' shows no empty percentage.
                     If ActivityRate_DiscountIfPupilInCentreTuition = 0 Then Return False
@@ -709,7 +709,7 @@ Partial Public Class DLInvoiceLineViewModel
             End Select
             'Put custom code here. Return False if fails, True if ok
             Select Case Me.ViewMode
-                Case TortenixCoreEnums.ViewMode.View
+                Case TortenixCoreEnums.ViewModeEnum.View
                     If ActivityRate_DiscountIfPupilInDirectSchoolTuition = 0 Then Return False
             End Select
             Return True
@@ -756,7 +756,7 @@ Partial Public Class DLInvoiceLineViewModel
             End Select
             'Put custom code here. Return False if fails, True if ok
             Select Case Me.ViewMode
-                Case TortenixCoreEnums.ViewMode.View
+                Case TortenixCoreEnums.ViewModeEnum.View
                     If ActivityRate_DiscountIfPupilInIndirectSchoolTuition = 0 Then Return False
             End Select
             Return True
@@ -803,7 +803,7 @@ Partial Public Class DLInvoiceLineViewModel
             End Select
             'Put custom code here. Return False if fails, True if ok
             Select Case Me.ViewMode
-                Case TortenixCoreEnums.ViewMode.View
+                Case TortenixCoreEnums.ViewModeEnum.View
                     If ActivityRate_DiscountIfPupilInGroup = 0 Then Return False
             End Select
             Return True
@@ -863,7 +863,7 @@ Partial Public Class DLInvoiceLineViewModel
             End Select
             'Put custom code here. Return False if fails, True if ok
             Select Case Me.ViewMode
-                Case TortenixCoreEnums.ViewMode.View
+                Case TortenixCoreEnums.ViewModeEnum.View
                     ' Nothing compares equal to "" here, so an unlinked line hides the billing
                     ' method in View mode.
                     If ActivityRate_BillingMethod = "" Then Return False

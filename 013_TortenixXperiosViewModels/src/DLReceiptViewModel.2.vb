@@ -8,6 +8,9 @@ Imports Tortenix.Xperios.Models
 Partial Public Class DLReceiptViewModel
     Inherits ContactLedgerViewModel
 
+    ' The ledger code of a receipt, the one the invoice screen sorts its related transactions by.
+    Public Const DLTransType As Integer = XperiosEnums.TransTypeEnum.DebtorLedgerReceipt
+
     Public Overloads ReadOnly Property ReceiptType_Formatted() As String
         Get
             If UserGetFormattedValue("ReceiptType", ReceiptType_Formatted) = False Then

@@ -7,6 +7,10 @@ Imports Utilities
 
 Partial Public Class DLRefundViewModel
     Inherits ContactLedgerViewModel
+
+    ' The ledger code of a refund.
+    Public Const DLTransType As Integer = XperiosEnums.TransTypeEnum.DebtorLedgerRefund
+
     Public ReadOnly Property AuthorisedBy_Mobile1_Visible As Boolean
         Get
             ' A per-field override from UserCodeCheckVisibility wins outright. Only when it

@@ -31,14 +31,14 @@ Partial Public Class DiaryViewModel
                     Else
                         ' Logging runs on the thread pool and is not awaited, so the getter
                         ' returns "" at once.
-                        Task.Run(Function() LogEventErrorAsync(Me.GetType.Name, "OwnerName : LKViewModel Undefined", LogEventTypeEnum.ErrorEventType, CatchLogMessages, CatchLogExceptions))
+                        Task.Run(Function() LogErrorAsync("OwnerName : LKViewModel Undefined", Me.GetType.Name, ""))
                         Return ""
                     End If
                 Else
                     If Not LKDiaryViewModel Is Nothing Then
                         Return LKDiaryViewModel.ContactName
                     Else
-                        Task.Run(Function() LogEventErrorAsync(Me.GetType.Name, "OwnerName : LKViewModel Undefined", LogEventTypeEnum.ErrorEventType, CatchLogMessages, CatchLogExceptions))
+                        Task.Run(Function() LogErrorAsync("OwnerName : LKViewModel Undefined", Me.GetType.Name, ""))
                         Return ""
                     End If
                 End If

@@ -200,6 +200,17 @@ Partial Public Class DiaryViewModel
         End Set
     End Property
 
+    Public ReadOnly Property RegisterKey_DisplayName As String
+        Get
+            If Bootstrapper.IsDesignMode Then
+                Return "(DisplayName)"
+            Else
+                ' Nothing when no register key lookup is loaded.
+                Return RegisterKey_RegisterKeyLK?.DisplayName
+            End If
+        End Get
+    End Property
+
     Public Property SchoolID_SchoolLK As LKSchoolViewModel
         Get
             Return m_SchoolID_SchoolLK
@@ -281,6 +292,24 @@ Partial Public Class DiaryViewModel
             m_TuitionApplicant_TuitionApplicantLK = value
             If m_TuitionApplicant_TuitionApplicantLK IsNot Nothing AndAlso (TuitionApplicant Is Nothing OrElse TuitionApplicant <> m_TuitionApplicant_TuitionApplicantLK.ID) Then
                 TuitionApplicant = m_TuitionApplicant_TuitionApplicantLK.ID
+                If Attached Then
+                    ParentCollection.Modified = True
+                Else
+                    Modified = True
+                End If
+            End If
+        End Set
+    End Property
+
+    Public Property VenueRoom_VenueRoomLK As LKVenueRoomViewModel
+        Get
+            Return m_VenueRoom_VenueRoomLK
+        End Get
+        Set(value As LKVenueRoomViewModel)
+            ' Setting Nothing clears the cached entry and leaves VenueRoom as it is.
+            m_VenueRoom_VenueRoomLK = value
+            If m_VenueRoom_VenueRoomLK IsNot Nothing AndAlso (VenueRoom Is Nothing OrElse VenueRoom <> m_VenueRoom_VenueRoomLK.ID) Then
+                VenueRoom = m_VenueRoom_VenueRoomLK.ID
                 If Attached Then
                     ParentCollection.Modified = True
                 Else

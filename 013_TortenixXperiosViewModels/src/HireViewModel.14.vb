@@ -399,7 +399,7 @@ Partial Public Class HireViewModel
         If _LoadTerm3InvoiceLineID_DLInvoiceLineLK_Called = False AndAlso _isNew Then
             _LoadTerm3InvoiceLineID_DLInvoiceLineLK_Called = True
             ' Only the property name is announced; nothing is loaded here.
-            Me.OnPropertyChanged("Term3InvoiceLineID_DLInvoiceLineLK")
+            Me.RaisePropertyChanged("Term3InvoiceLineID_DLInvoiceLineLK")
         End If
 
     End Function

@@ -652,28 +652,11 @@ Partial Public Class HireViewModel
     End Property
 
     ''' <summary>
-    ''' Loads the second invoice-line lookup on a background task and then announces it. If the load
-    ''' throws, the exception is rethrown. Finally still releases the write lock, and no change
-    ''' notification is raised.
+    ''' Awaits the term 5 invoice-line lookup (OnTerm5InvoiceLineIDChanged), which announces it once
+    ''' loaded. With no ID set there is nothing to load.
     ''' </summary>
     Public Async Function EnsureTerm5InvoiceLineID_DLInvoiceLineLKLoadedAsync() As Task
-        Await BackgroundInvokeWithStatus(Async Function()
-                                             VMLock.EnterWriteLock()
-                                             Try
-                                                 ' The field is replaced while the write lock is
-                                                 ' held, so other users of VMLock wait until the new
-                                                 ' lookup is in place.
-                                                 Me.m_Term5InvoiceLineID_DLInvoiceLineLK = Await Term5InvoiceLineID_DLInvoiceLineLKAsync()
-                                             Catch ex As Exception
-                                                 Throw
-                                             Finally
-                                                 VMLock.ExitWriteLock()
-                                             End Try
-                                             ' This is raised only after the write lock is
-                                             ' released, so listeners that read the lookup back do
-                                             ' not run while the lock is still held.
-                                             Me.OnPropertyChanged("Term5InvoiceLineID_DLInvoiceLineLK")
-                                         End Function, 20000, "", XperiosLanguage.GetLanguageString("_BackgroundLoad", "Loading..."))
+        If Me.Term5InvoiceLineID.HasValue Then Await OnTerm5InvoiceLineIDChanged()
     End Function
 
 #End Region

@@ -254,7 +254,7 @@ Partial Public Class HireViewModel
 
 #Region "Property Term3InvoiceLineID_SourceID: Source ID. "
 
-  <VSEditor("tblDLInvoiceLine", "SourceID", "")>
+  <VSEditor("tblDLInvoiceLine", "SourceID")>
   Public ReadOnly Property Term3InvoiceLineID_SourceID As System.Guid?
     Get
       If Bootstrapper.IsDesignMode = True Then
@@ -306,7 +306,7 @@ Partial Public Class HireViewModel
 
 #Region "Property Term3InvoiceLineID_ActivityRate: Activity Rate. "
 
-  <VSEditor("tblDLInvoiceLine", "ActivityRate", "")>
+  <VSEditor("tblDLInvoiceLine", "ActivityRate")>
   Public ReadOnly Property Term3InvoiceLineID_ActivityRate As System.Guid?
     Get
       If Bootstrapper.IsDesignMode = True Then
@@ -355,7 +355,7 @@ Partial Public Class HireViewModel
 
 #Region "Property Term3InvoiceLineID_PupilID: Pupil ID. "
 
-  <VSEditor("tblDLInvoiceLine", "PupilID", "")>
+  <VSEditor("tblDLInvoiceLine", "PupilID")>
   Public ReadOnly Property Term3InvoiceLineID_PupilID As System.Guid?
     Get
       If Bootstrapper.IsDesignMode = True Then
@@ -404,7 +404,7 @@ Partial Public Class HireViewModel
 
 #Region "Property Term3InvoiceLineID_PaidValue: Paid Value. "
 
-  <VSEditor("tblDLInvoiceLine", "PaidValue", "")>
+  <VSEditor("tblDLInvoiceLine", "PaidValue")>
   Public ReadOnly Property Term3InvoiceLineID_PaidValue As Decimal
     Get
       If Bootstrapper.IsDesignMode = True Then
@@ -468,7 +468,7 @@ Partial Public Class HireViewModel
 
 #Region "Property Term3InvoiceLineID_Reference: Reference "
 
-  <VSEditor("tblDLInvoiceLine", "Reference", "", MaxLength:=100)>
+  <VSEditor("tblDLInvoiceLine", "Reference", MaxLength:=100)>
   Public ReadOnly Property Term3InvoiceLineID_Reference As String
     Get
       If Bootstrapper.IsDesignMode = True Then
@@ -585,7 +585,7 @@ Partial Public Class HireViewModel
     End Get
   End Property
 
-  <VSEditor("tblDLInvoiceLine", "TransID", "")>
+  <VSEditor("tblDLInvoiceLine", "TransID")>
   Public ReadOnly Property Term4InvoiceLineID_TransID As System.Guid
     Get
       If Bootstrapper.IsDesignMode = True Then

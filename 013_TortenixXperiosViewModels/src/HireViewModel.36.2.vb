@@ -28,7 +28,7 @@ Partial Public Class HireViewModel
                     ' This is fire and forget, so nothing observes the task's result or
                     ' exceptions here. Each read made while the cache is missing or mismatched
                     ' queues another load, and a single display pass can queue several.
-                    Task.Run(Async Function() Await EnsureProgressedFrom_HireLKLoadedAsync())
+                    Task.Run(Function() EnsureProgressedFrom_HireLKLoadedAsync())
                 End If
             Else
                 ' With no ProgressedFrom ID there is nothing to look up, so the cache is

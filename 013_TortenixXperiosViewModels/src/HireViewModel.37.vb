@@ -14,20 +14,20 @@ Public Partial Class HireViewModel
 
 #Region "SubTabs"
 #Region " Details "
-    Protected Overrides Async Function LoadDetailsAsync() As Task(Of ServerReplyContext)
+    Protected Async Function LoadDetailsAsync() As Task(Of ServerReplyContext)
         ' Lookups are awaited before the item, in both Details and DetailHistory.
         Await ParentCollection.LoadLookupsAsync()
         Return Await EnsureItemLoadedAsync
     End Function
 #End Region
 #End Region
-    Protected Overrides Async Function LoadResourceAsync() As Task(Of ServerReplyContext)
+    Protected Async Function LoadResourceAsync() As Task(Of ServerReplyContext)
         ' Unlike evidence and teacher contact, resources are re-read on every call.
         Await ParentCollection.ResourceAssignmentViewModelCollection.UpdateListAsync(DataEnums.ObjectStateActionEnum.Read)
 
         Return Await MyBase.AfterUpdateUserCodeAsync()
     End Function
-    Protected Overrides Async Function LoadEvidenceAsync() As Task(Of ServerReplyContext)
+    Protected Async Function LoadEvidenceAsync() As Task(Of ServerReplyContext)
         Dim oServerReplyContext As New ServerReplyContext
         '------------------------------------------------------------------------------------
         ' Load Evidence
@@ -48,7 +48,7 @@ Public Partial Class HireViewModel
         Return oServerReplyContext
     End Function
 
-    Protected Overrides Async Function LoadDetailHistoryAsync() As Task(Of ServerReplyContext)
+    Protected Async Function LoadDetailHistoryAsync() As Task(Of ServerReplyContext)
         Dim oServerReplyContext As ServerReplyContext
 
         Await ParentCollection.LoadLookupsAsync()

@@ -36,70 +36,9 @@ Partial Public Class HireViewModel
         ' Uses this view model's own ID.
         Return Await GetItemAsync(Me.ID, IncludeDependantsMask)
     End Function
-    ''' <summary>
-    ''' Sets ItemState to Fetching, then loads the item, its lookups, linked tables, timeline
-    ''' summary and the user's access rights. It ends as Fetched or Null.
-    ''' </summary>
-    Public Overrides Async Function GetItemAsync(ID As Guid, Optional IncludeDependantsMask As Int32 = 0) As Task(Of ServerReplyContext)
-        Dim res As ServerReplyContext
-        Dim HireProxy As HireProxy
-        Dim wasModified As Boolean
-
-        Me.ItemState = ModelState.Fetching
-        HireProxy = New HireProxy(Bootstrapper.ConnectionDetail)
-        ' Read before ItemModel is replaced so the flag can be put back afterwards, whatever that
-        ' assignment does to it.
-        wasModified = Me.Modified
-
-        'Get item
-        res = Await HireProxy.GetItemAsync(ID)
-        ' Information replies take the same path as Success. On any other mode, ItemModel, ItemID
-        ' and access rights keep their old values and ItemState ends as Null.
-        If res.Mode = ServerReplyMode.Success Or res.Mode = ServerReplyMode.Information Then
-            Me.ItemModel = HireProxy.ItemModel
-            ' Puts the unsaved-changes flag back to its value from before the fetch.
-            Me.Modified = wasModified
-
-            'Load Links
-            Await LoadLookupsAsync()
-            ' Runs only after the lookups have loaded, and before the linked tables are fetched.
-            Me.ForeignKeyRelationChanged()
-            Await Me.GetLinkedTablesAsync()
-
-            'Load dependants
-            Dim HireProxyTL As New HireProxy(Bootstrapper.ConnectionDetail)
-            ' The timeline reply replaces res, so the final ItemState and the returned reply
-            ' reflect this step rather than the item fetch. If it fails, ItemModel keeps the
-            ' fetched item, but ItemState still ends as Null.
-            res = Await HireProxyTL.GetTimelineAsync(Me.ItemModel, RetrieveMode.Retrieve, RetrieveBackendMode.Summary, IncludeDependantsMask)
-            If res.IsSuccess Then Me.ItemModel = HireProxyTL.ItemModel
-
-            ' ItemID is taken from the model after the timeline step, which may have replaced it.
-            Me.ItemID = Me.ItemModel.HireID
-
-            'Get the access rights of the current user for this item
-            Me.UserAccessRight = HireProxy.UserAccessRight
-
-            'Refresh dependants
-            Me.PropagateDependant(Nothing, Nothing, True)
-        End If
-
-        Me.ItemState = If(res.IsSuccess, ModelState.Fetched, ModelState.Null)
-        Return res
-    End Function
 #End Region
 
 #Region " Linked Table Loading "
-    Public Overrides Async Function LoadLookupsAsync() As Task(Of Boolean)
-        Dim HireProxy As New HireProxy(Bootstrapper.ConnectionDetail)
-        'Get lookups
-        Await HireProxy.GetLKItemsAsync(Me.LKHireViewModel.LKHireModel)
-        'Mark as loaded
-        Me.LKHireViewModel.LK_Loaded = HireProxy.LK_Loaded
-        ' The loaded flag comes from the proxy. LKHireViewModel must be set before this runs, as
-        ' it is dereferenced without a check.
-        Return Me.LKHireViewModel.LK_Loaded
-    End Function
 #End Region
 
 #Region " Custom properties (HireModel) "

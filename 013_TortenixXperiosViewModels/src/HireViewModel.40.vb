@@ -21,14 +21,6 @@ Partial Public Class HireViewModel
         Dim result As Core.ServerReplyContext = Await Me.LoadLookupTeacherAsync()
     End Function
 
-    Public Async Function LoadSchool() As Task
-        Dim result As Core.ServerReplyContext = Await Me.LoadLookupSchoolAsync()
-    End Function
-
-    Public Async Function LoadCentre() As Task
-        Dim result As Core.ServerReplyContext = Await Me.LoadLookupCentreAsync()
-    End Function
-
     Public Async Function LoadAssignments() As Task
         Dim result As Core.ServerReplyContext = Await Me.ParentCollection.LoadAssignmentsAsync(Me.HireID)
         Me.ResourceAssignmentsLoaded = True
@@ -54,20 +46,6 @@ Partial Public Class HireViewModel
         Me.RaisePropertyChanged("TuitionApplicantViewModel")
 
     End Function
-
-    ''' <summary>
-    ''' Returns a multiline array of values that are used in the summary output in a treeview
-    ''' </summary>
-    Public Overrides ReadOnly Property OutputInformation As String()
-        Get
-            Dim out As New List(Of String)
-            ' The hire ID is the first summary line, ahead of the base lines.
-            out.Add(HireID)
-            out.AddRange(MyBase.OutputInformation)
-
-            Return out.ToArray()
-        End Get
-    End Property
 
     ''' <summary>
     ''' Depicts if we should collect current resource information

@@ -36,7 +36,6 @@ Partial Public Class HireViewModel
     Public Overrides ReadOnly Property MultiDiscount_Visible As Boolean
         Get
             Dim result As Boolean
-            Dim screenCode As String = Me.Parent_MultiDiscount
 
             ' Visibility rule shared by every _Visible property here: a user setting of
             ' Visible always shows the field, Undefined or any other setting hides it, and
@@ -88,7 +87,6 @@ Partial Public Class HireViewModel
             ' A user-supplied formatted value takes precedence over the built-in formatting
             ' below.
             If Me.UserGetFormattedValue("MultiDiscountType", outVal) = False Then
-                Dim screenCode As String = Me.Parent_MultiDiscountType
 
                 If MultiDiscountType Is Nothing Then
                     outVal = ""
@@ -159,7 +157,6 @@ Partial Public Class HireViewModel
     Public Overrides ReadOnly Property MultiDiscountType_Visible As Boolean
         Get
             Dim result As Boolean
-            Dim screenCode As String = Me.Parent_MultiDiscountType
 
             Select Case Me.UserCodeCheckVisibility("MultiDiscountType")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Undefined
@@ -257,7 +254,6 @@ Partial Public Class HireViewModel
     Public Overrides ReadOnly Property MultiDiscountValue_Visible As Boolean
         Get
             Dim result As Boolean
-            Dim screenCode As String = Me.Parent_MultiDiscountValue
 
             Select Case Me.UserCodeCheckVisibility("MultiDiscountValue")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Undefined
@@ -340,7 +336,6 @@ Partial Public Class HireViewModel
     Public Overrides ReadOnly Property Narrative_Visible As Boolean
         Get
             Dim result As Boolean
-            Dim screenCode As String = Me.Parent_Narrative
 
             Select Case Me.UserCodeCheckVisibility("Narrative")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Undefined
@@ -423,7 +418,6 @@ Partial Public Class HireViewModel
     Public Overrides ReadOnly Property Notes_Visible As Boolean
         Get
             Dim result As Boolean
-            Dim screenCode As String = Me.Parent_Notes
 
             Select Case Me.UserCodeCheckVisibility("Notes")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Undefined
@@ -547,7 +541,6 @@ Partial Public Class HireViewModel
     Public Overrides ReadOnly Property OfferDate_Visible As Boolean
         Get
             Dim result As Boolean
-            Dim screenCode As String = Me.Parent_OfferDate
 
             Select Case Me.UserCodeCheckVisibility("OfferDate")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Undefined
@@ -655,7 +648,6 @@ Partial Public Class HireViewModel
     Public Overrides ReadOnly Property ProgressedFrom_Visible As Boolean
         Get
             Dim result As Boolean
-            Dim screenCode As String = Me.Parent_ProgressedFrom
 
             Select Case Me.UserCodeCheckVisibility("ProgressedFrom")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Undefined

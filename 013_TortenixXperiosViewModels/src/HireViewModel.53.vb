@@ -406,6 +406,13 @@ Partial Public Class HireViewModel
     Private m_HireAssignmentsLoaded As Boolean = False
 
     ''' <summary>
+    ''' Run by the _Label properties when a user label replaces the default one; a derived view
+    ''' model overrides it to react.
+    ''' </summary>
+    Protected Overridable Sub UserLabelDscChanged()
+    End Sub
+
+    ''' <summary>
     ''' The "Assigned" and "Available" pages provide a list of assigned resources to the user
     ''' </summary>
     ''' <remarks></remarks>

@@ -103,10 +103,6 @@ Partial Public Class HireViewModel
 
     End Function
 
-    Public Overrides Async Function GetPupilActivityAsync() As Task(Of ServerReplyContext)
-        Return Await GetXperiosPupilActivityAsync()
-    End Function
-
     Public Overrides Sub PropertyModified(Of P)(PropertyName As String, OldValue As P, Optional SetModified As Boolean = True)
         Select Case PropertyName
             Case NameOf(PupilViewModel)

@@ -19,7 +19,7 @@ Partial Public Class HireViewModel
   ''' Async Sub, so the caller does not wait for the lookup or see its exceptions. A failure is
   ''' reported through DisplayErrorMessage instead.
   ''' </summary>
-  Private Async Sub OnTerm4InvoiceLineIDChanged()
+  Private Async Function OnTerm4InvoiceLineIDChanged() As Task
     ' Calls the server only when no summary is cached or the cached one belongs to a different
     ' invoice line.
     If Me.m_Term4InvoiceLineID_DLInvoiceLineLK Is Nothing OrElse Me.m_Term4InvoiceLineID_DLInvoiceLineLK.ID <> Me.Term4InvoiceLineID Then
@@ -40,9 +40,9 @@ Partial Public Class HireViewModel
         LookupPopulated("Term4InvoiceLineID_DLInvoiceLineLK")
       End If
     End If
-  End Sub
+  End Function
 
-  Private Async Sub OnTerm5InvoiceLineIDChanged()
+  Private Async Function OnTerm5InvoiceLineIDChanged() As Task
     ' Same pattern as term 4: only calls the server when the cached summary is missing or stale.
     If Me.m_Term5InvoiceLineID_DLInvoiceLineLK Is Nothing OrElse Me.m_Term5InvoiceLineID_DLInvoiceLineLK.ID <> Me.Term5InvoiceLineID Then
       Dim Proxy As New DataProxy.DLInvoiceLineProxy(Me.UseMaster, False)
@@ -56,9 +56,9 @@ Partial Public Class HireViewModel
         LookupPopulated("Term5InvoiceLineID_DLInvoiceLineLK")
       End If
     End If
-  End Sub
+  End Function
 
-  Private Async Sub OnTerm6InvoiceLineIDChanged()
+  Private Async Function OnTerm6InvoiceLineIDChanged() As Task
     ' Same pattern as term 4: only calls the server when the cached summary is missing or stale.
     If Me.m_Term6InvoiceLineID_DLInvoiceLineLK Is Nothing OrElse Me.m_Term6InvoiceLineID_DLInvoiceLineLK.ID <> Me.Term6InvoiceLineID Then
       Dim Proxy As New DataProxy.DLInvoiceLineProxy(Me.UseMaster, False)
@@ -72,9 +72,9 @@ Partial Public Class HireViewModel
         LookupPopulated("Term6InvoiceLineID_DLInvoiceLineLK")
       End If
     End If
-  End Sub
+  End Function
 
-  Private Async Sub OnTransferedFromChanged()
+  Private Async Function OnTransferedFromChanged() As Task
     ' Same caching rule, applied to the hire this one was transferred from.
     If Me.m_TransferedFrom_HireLK Is Nothing OrElse Me.m_TransferedFrom_HireLK.ID <> Me.TransferedFrom Then
       Dim Proxy As New DataProxy.HireProxy(Me.UseMaster, False)
@@ -88,9 +88,9 @@ Partial Public Class HireViewModel
         LookupPopulated("TransferedFrom_HireLK")
       End If
     End If
-  End Sub
+  End Function
 
-  Private Async Sub OnProgressedFromChanged()
+  Private Async Function OnProgressedFromChanged() As Task
     ' Same caching rule, applied to the hire this one was progressed from.
     If Me.m_ProgressedFrom_HireLK Is Nothing OrElse Me.m_ProgressedFrom_HireLK.ID <> Me.ProgressedFrom Then
       Dim Proxy As New DataProxy.HireProxy(Me.UseMaster, False)
@@ -104,9 +104,9 @@ Partial Public Class HireViewModel
         LookupPopulated("ProgressedFrom_HireLK")
       End If
     End If
-  End Sub
+  End Function
 
-  Private Async Sub OnPupilIDChanged()
+  Private Async Function OnPupilIDChanged() As Task
     ' Same caching rule, applied to the pupil summary.
     If Me.m_PupilID_PupilLK Is Nothing OrElse Me.m_PupilID_PupilLK.ID <> Me.PupilID Then
       Dim Proxy As New DataProxy.PupilProxy(Me.UseMaster, False)
@@ -120,17 +120,33 @@ Partial Public Class HireViewModel
         LookupPopulated("PupilID_PupilLK")
       End If
     End If
-  End Sub
+  End Function
 
 #End Region
 
+  ''' <summary>
+  ''' Await the lookups above, so callers resume once the linked record is in place. With no ID set
+  ''' there is nothing to load.
+  ''' </summary>
+  Public Async Function EnsureTerm4InvoiceLineID_DLInvoiceLineLKLoadedAsync() As Task
+    If Me.Term4InvoiceLineID.HasValue Then Await OnTerm4InvoiceLineIDChanged()
+  End Function
+
+  Public Async Function EnsureTerm6InvoiceLineID_DLInvoiceLineLKLoadedAsync() As Task
+    If Me.Term6InvoiceLineID.HasValue Then Await OnTerm6InvoiceLineIDChanged()
+  End Function
+
+  Public Async Function EnsureProgressedFrom_HireLKLoadedAsync() As Task
+    If Me.ProgressedFrom.HasValue Then Await OnProgressedFromChanged()
+  End Function
+
 #Region " Ensure Item Loaded "
 
-  Protected Overrides Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
+  Public Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
     ' Lookup lists are awaited before the base load, so they are in place before the record is
     ' loaded.
     Dim LookupsLoaded As Boolean = Await Me.ParentCollection.LoadLookupsAsync
-    Return Await MyBase.EnsureItemLoadedAsync
+    Return Await Me.GetItemAsync()
   End Function
 
 #End Region

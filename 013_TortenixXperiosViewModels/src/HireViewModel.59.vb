@@ -13,7 +13,7 @@ Public Partial Class HireViewModel
     ''' Steps run in order, and each runs only if the one before succeeded. The first failing reply
     ''' is returned unchanged, and Modified is cleared only after the after-update hook succeeds.
     ''' </summary>
-    Public Overrides Async Function UpdateUserCodeAsync() As Core.ServerReplyContext
+    Public Overrides Async Function SaveDataAsync() As Task(Of ServerReplyContext)
 
         Dim Result As ServerReplyContext
 
@@ -23,7 +23,7 @@ Public Partial Class HireViewModel
 
             Dim objHireProxy As New HireProxy(Me.UseMaster, False)
 
-            Result = Await objHireProxy.UpdateHireAsync(Me.ItemModel)
+            Result = Await objHireProxy.UpdateHireModelAsync(Me.ItemModel)
 
             If (Result.Success) Then
                 Result = Await Me.AfterUpdateUserCodeAsync()
@@ -32,7 +32,7 @@ Public Partial Class HireViewModel
                     Me.Modified = False
                     ' The lookup refresh reuses the same proxy, and its outcome never changes the
                     ' Result returned.
-                    Await Me.UpdateLKDataAsync(objHireProxy)
+                    Await SynchronizeWithSyncDatabaseUserCodeAsync(objHireProxy, Me)
                 End If
             End If
         End If
@@ -136,9 +136,9 @@ Public Partial Class HireViewModel
     ''' The base result is ignored, so LookupsLoaded is set and True is returned even if the base
     ''' load reported failure.
     ''' </summary>
-    Public Overrides Async Function LoadLookupDataAsync() As Task(Of Boolean)
+    Public Async Function LoadLookupDataAsync() As Task(Of Boolean)
 
-        Await MyBase.LoadLookupDataAsync()
+        Await MyBase.LoadLookupsAsync()
 
         Me.LookupsLoaded = True
 
@@ -174,6 +174,12 @@ Public Partial Class HireViewModel
     Public Async Function LoadTerm3InvoiceLineID_DLInvoiceLineLKAsync() As Task
 
         Await Me.EnsureTerm3InvoiceLineID_DLInvoiceLineLKLoadedAsync()
+
+    End Function
+
+    Public Async Function LoadTerm4InvoiceLineID_DLInvoiceLineLKAsync() As Task
+
+        Await Me.EnsureTerm4InvoiceLineID_DLInvoiceLineLKLoadedAsync()
 
     End Function
 

@@ -63,7 +63,7 @@ Partial Public Class HireViewModel
             If IsDesignMode = True Then Return 1
             Dim costViewModel As LKActivityRateViewModel = Me.ActivityRate_ActivityRateLK
             ' In a Single property, Return Nothing yields 0. A missing rate and a stored zero both
-            ' give 0, and both hide the field outside Preview.
+            ' give 0, and both hide the field outside design (preview) mode.
             If costViewModel Is Nothing Then Return Nothing
             Return costViewModel.ContactTimeEquiv
         End Get
@@ -97,12 +97,12 @@ Partial Public Class HireViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case MyBase.ViewMode
-                        ' Preview always shows the field, so fields holding 0 or no rate still
+                        ' Design (preview) mode always shows the field, so fields holding 0 or no rate still
                         ' appear there.
-                        Case Preview
+                        Case ViewModeEnum.DesignMode
                             Return True
                         Case Else
-                            ' This is an exact comparison. Outside Preview, a value of exactly 0
+                            ' This is an exact comparison. Outside design mode, a value of exactly 0
                             ' hides the field. Any other value, however small or negative, shows
                             ' it.
                             If Me.ActivityRate_ContactTimeEquiv = 0 Then Return False
@@ -143,10 +143,10 @@ Partial Public Class HireViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case MyBase.ViewMode
-                        Case Preview
+                        Case ViewModeEnum.DesignMode
                             Return True
                         Case Else
-                            ' A band of 0 pupils hides the field outside Preview, exactly as a
+                            ' A band of 0 pupils hides the field outside design mode, exactly as a
                             ' missing rate does.
                             If Me.ActivityRate_ContactTimeBand1Pupils = 0 Then Return False
                             Return True
@@ -190,7 +190,7 @@ Partial Public Class HireViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case MyBase.ViewMode
-                        Case Preview
+                        Case ViewModeEnum.DesignMode
                             Return True
                         Case Else
                             If Me.ActivityRate_ContactTimeBand1Duration = 0 Then Return False
@@ -235,7 +235,7 @@ Partial Public Class HireViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case MyBase.ViewMode
-                        Case Preview
+                        Case ViewModeEnum.DesignMode
                             Return True
                         Case Else
                             If Me.ActivityRate_ContactTimeBand2Duration = 0 Then Return False
@@ -331,7 +331,7 @@ Partial Public Class HireViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case MyBase.ViewMode
-                        Case Preview
+                        Case ViewModeEnum.DesignMode
                             Return True
                         Case Else
                             ' VB string equality treats Nothing as equal to "". This test hides
@@ -533,7 +533,7 @@ Partial Public Class HireViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case MyBase.ViewMode
-                        Case Preview
+                        Case ViewModeEnum.DesignMode
                             Return True
                         Case Else
                             If Me.ActivityRate_DiscountIfPupilInCentreTuition = 0 Then Return False
@@ -578,7 +578,7 @@ Partial Public Class HireViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case MyBase.ViewMode
-                        Case Preview
+                        Case ViewModeEnum.DesignMode
                             Return True
                         Case Else
                             If Me.ActivityRate_DiscountIfPupilInDirectSchoolTuition = 0 Then Return False
@@ -623,7 +623,7 @@ Partial Public Class HireViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case MyBase.ViewMode
-                        Case Preview
+                        Case ViewModeEnum.DesignMode
                             Return True
                         Case Else
                             If Me.ActivityRate_DiscountIfPupilInIndirectSchoolTuition = 0 Then Return False
@@ -668,7 +668,7 @@ Partial Public Class HireViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case MyBase.ViewMode
-                        Case Preview
+                        Case ViewModeEnum.DesignMode
                             Return True
                         Case Else
                             If Me.ActivityRate_DiscountIfPupilInGroup = 0 Then Return False
@@ -723,11 +723,11 @@ Partial Public Class HireViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case MyBase.ViewMode
-                        Case Preview
+                        Case ViewModeEnum.DesignMode
                             Return True
                         Case Else
                             ' Nothing compares equal to "" here, so an absent rate hides the field
-                            ' outside Preview.
+                            ' outside design mode.
                             If Me.ActivityRate_BillingMethod = "" Then Return False
                             Return True
                     End Select

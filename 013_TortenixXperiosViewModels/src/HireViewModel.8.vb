@@ -5,14 +5,17 @@ Imports Tortenix.Xperios.Core
 Partial Public Class HireViewModel
 
 	''' <summary>
-	''' Loads the booker only when Booker_BookerLK yields Nothing, so calling this after a load does
-	''' nothing. The handler is attached only to the instance loaded here, so Booker_PropertyChanged
-	''' hears changes on that booker and no other.
+	''' Loads the booker lookup item for Booker unless the one held is already that booker's, so
+	''' calling this after a load does nothing. It reads the field, not Booker_BookerLK, whose getter
+	''' starts this load.
 	''' </summary>
 	Public Async Function EnsureBooker_BookerLKLoadedAsync() As Task
-		If Booker_BookerLK Is Nothing Then
-			_Booker_BookerLKActive = Await LKBookerViewModel.LoadViewModel(_BookerLK)
-			AddHandler _Booker_BookerLKActive.PropertyChanged, AddressOf Booker_PropertyChanged
+		If Booker.HasValue AndAlso (m_Booker_BookerLK Is Nothing OrElse m_Booker_BookerLK.ID <> Booker) Then
+			Dim Reply = Await New DataProxy.BookerProxy(UseMaster, False).BookerLookupItemAsync(Booker.Value)
+			If Reply.Success AndAlso Reply.Model IsNot Nothing Then
+				m_Booker_BookerLK = New LKBookerViewModel With {.LKBookerModel = Reply.Model}
+				RaisePropertyChanged("Booker_BookerLK")
+			End If
 		End If
 	End Function
 	<VSEditor("tblContact", "ContactName", MaxLength:=100)>
@@ -728,13 +731,15 @@ Partial Public Class HireViewModel
 	End Property
 
 	''' <summary>
-	''' Works like the booker loader. It loads only when Debtor_DebtorLK yields Nothing, and it
-	''' attaches Debtor_PropertyChanged to the newly loaded debtor.
+	''' Works like the booker loader, for the debtor lookup item of Debtor.
 	''' </summary>
 	Public Async Function EnsureDebtor_DebtorLKLoadedAsync() As Task
-		If Debtor_DebtorLK Is Nothing Then
-			_Debtor_DebtorLKActive = Await LKDebtorViewModel.LoadViewModel(_DebtorLK)
-			AddHandler _Debtor_DebtorLKActive.PropertyChanged, AddressOf Debtor_PropertyChanged
+		If Debtor.HasValue AndAlso (m_Debtor_DebtorLK Is Nothing OrElse m_Debtor_DebtorLK.ID <> Debtor) Then
+			Dim Reply = Await New DataProxy.DebtorProxy(UseMaster, False).DebtorLookupItemAsync(Debtor.Value)
+			If Reply.Success AndAlso Reply.Model IsNot Nothing Then
+				m_Debtor_DebtorLK = New LKDebtorViewModel With {.LKDebtorModel = Reply.Model}
+				RaisePropertyChanged("Debtor_DebtorLK")
+			End If
 		End If
 	End Function
 	<VSEditor("tblDebtor", "AccountNo", MaxLength:=30)>

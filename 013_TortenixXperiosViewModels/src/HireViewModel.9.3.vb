@@ -251,7 +251,7 @@ Partial Public Class HireViewModel
 
 
     Protected Friend Async Function GetLinkedTablesAsync() As Task(Of ServerReplyContext)
-        Return Await LoadDependantsAsync()
+        Return Await LoadLinkedTablesAsync()
     End Function
 
 #End Region
@@ -272,20 +272,6 @@ Partial Public Class HireViewModel
 #End Region
 
 #Region "Save Data Procedures"
-    Public Overrides Async Function SaveDataAsync() As Task(Of ServerReplyContext)
-        Dim HireProxy As New HireProxy
-        ' ItemModel is passed to the proxy as IHireModel.
-        Dim EditModel As IHireModel = ItemModel
-        Return Await HireProxy.SaveHireAsync(EditModel)
-    End Function
-
-    ''' <summary>
-    ''' The caller supplies the proxy, so several lookup updates can share one HireProxy.
-    ''' </summary>
-    Public Async Function UpdateLKDataAsync(HireProxy As HireProxy) As Task
-        Dim EditModel As IHireModel = ItemModel
-        Await HireProxy.UpdateHireLK(EditModel)
-    End Function
 
 #End Region
 

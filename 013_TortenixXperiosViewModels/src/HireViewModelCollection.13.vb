@@ -17,7 +17,7 @@ Partial Public Class HireViewModelCollection
 
             ' An item already in the list is matched by KeyField and given the new model, so a
             ' repeat load updates it rather than adding a second view model.
-            vm = CType(VmList.Where(Function(x) x.KeyField = Model.HireID).FirstOrDefault(), HireViewModel)
+            vm = CType(VmList.Where(Function(x) x.ID = Model.HireID).FirstOrDefault(), HireViewModel)
 
             If vm Is Nothing Then
                 vm = New HireViewModel(Me, True, Model, Nothing, False)

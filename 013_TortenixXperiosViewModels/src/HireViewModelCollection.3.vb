@@ -25,7 +25,7 @@ Partial Public Class HireViewModelCollection
             For Each itm In listreply.ModelList
                 ' This check runs only when appending. When the list was cleared, nothing is
                 ' skipped, so repeats within the reply itself are kept.
-                If ((ClearList = False) AndAlso (VmList.Any(Function(p As IPupilActivityViewModel) p.PupilActivityGuid = itm.PupilActivityGuid))) Then Continue For
+                If ((ClearList = False) AndAlso (VmList.Any(Function(p As IPupilActivityViewModel) p.ID = itm.ID))) Then Continue For
 
                 Await New HireViewModel(Me, True, Nothing, New LKHireViewModel With {.LKHireModel = itm}, False).InitialiseDataloadAsync
 
@@ -45,7 +45,7 @@ Partial Public Class HireViewModelCollection
             If (listreply.Success = False) Then Return listreply.ToServerReplyContext
 
             For Each itm In listreply.ModelList
-                If ((ClearList = False) AndAlso (VmList.Any(Function(p As IPupilActivityViewModel) p.PupilActivityGuid = itm.PupilActivityGuid))) Then Continue For
+                If ((ClearList = False) AndAlso (VmList.Any(Function(p As IPupilActivityViewModel) p.ID = itm.ID))) Then Continue For
 
                 Await New HireViewModel(Me, True, Nothing, New LKHireViewModel With {.LKHireModel = itm}, False).InitialiseDataloadAsync
 
@@ -65,7 +65,7 @@ Partial Public Class HireViewModelCollection
             If (listreply.Success = False) Then Return listreply.ToServerReplyContext
 
             For Each itm In listreply.ModelList
-                If ((ClearList = False) AndAlso (VmList.Any(Function(p As IPupilActivityViewModel) p.PupilActivityGuid = itm.PupilActivityGuid))) Then Continue For
+                If ((ClearList = False) AndAlso (VmList.Any(Function(p As IPupilActivityViewModel) p.ID = itm.ID))) Then Continue For
 
                 Await New HireViewModel(Me, True, Nothing, New LKHireViewModel With {.LKHireModel = itm}, False).InitialiseDataloadAsync
 
@@ -85,7 +85,7 @@ Partial Public Class HireViewModelCollection
             If (listreply.Success = False) Then Return listreply.ToServerReplyContext
 
             For Each itm In listreply.ModelList
-                If ((ClearList = False) AndAlso (VmList.Any(Function(p As IPupilActivityViewModel) p.PupilActivityGuid = itm.PupilActivityGuid))) Then Continue For
+                If ((ClearList = False) AndAlso (VmList.Any(Function(p As IPupilActivityViewModel) p.ID = itm.ID))) Then Continue For
 
                 Await New HireViewModel(Me, True, Nothing, New LKHireViewModel With {.LKHireModel = itm}, False).InitialiseDataloadAsync
 

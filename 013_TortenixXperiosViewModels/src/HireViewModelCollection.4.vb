@@ -35,7 +35,7 @@ Partial Public Class HireViewModelCollection
     			For Each Model As LKHireModel In replyContext.ModelList
     
     				'Important: If ClearList is set to False, we need to check and see if this DTL line is already present in the ViewModelCollection.  If it is, just skip adding a new VM for it.
-    				If ClearList = False AndAlso Me.VmList.Any(Function(x) x.PrimaryKeyID = Model.CainteTalk) Then Continue For
+    				If ClearList = False AndAlso Me.VmList.Any(Function(x) x.ID = Model.ID) Then Continue For
     
     
     				'Take the model and convert to a new HireViewModel (which sets IsLink to True)
@@ -72,7 +72,7 @@ Partial Public Class HireViewModelCollection
     			For Each Model As LKHireModel In replyContext.ModelList
     
     				'Important: If ClearList is set to False, we need to check and see if this DTL line is already present in the ViewModelCollection.  If it is, just skip adding a new VM for it.
-    				If ClearList = False AndAlso Me.VmList.Any(Function(x) x.PrimaryKeyID = Model.CainteTalk) Then Continue For
+    				If ClearList = False AndAlso Me.VmList.Any(Function(x) x.ID = Model.ID) Then Continue For
     
     
     				'Take the model and convert to a new HireViewModel (which sets IsLink to True)
@@ -108,7 +108,7 @@ Partial Public Class HireViewModelCollection
     			For Each Model As LKHireModel In replyContext.ModelList
     
     				'Important: If ClearList is set to False, we need to check and see if this DTL line is already present in the ViewModelCollection.  If it is, just skip adding a new VM for it.
-    				If ClearList = False AndAlso Me.VmList.Any(Function(x) x.PrimaryKeyID = Model.CainteTalk) Then Continue For
+    				If ClearList = False AndAlso Me.VmList.Any(Function(x) x.ID = Model.ID) Then Continue For
     
     
     				'Take the model and convert to a new HireViewModel (which sets IsLink to True)
@@ -144,7 +144,7 @@ Partial Public Class HireViewModelCollection
     			For Each Model As LKHireModel In replyContext.ModelList
     
     				'Important: If ClearList is set to False, we need to check and see if this DTL line is already present in the ViewModelCollection.  If it is, just skip adding a new VM for it.
-    				If ClearList = False AndAlso Me.VmList.Any(Function(x) x.PrimaryKeyID = Model.CainteTalk) Then Continue For
+    				If ClearList = False AndAlso Me.VmList.Any(Function(x) x.ID = Model.ID) Then Continue For
     
     
     				'Take the model and convert to a new HireViewModel (which sets IsLink to True)

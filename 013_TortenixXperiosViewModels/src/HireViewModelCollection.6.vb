@@ -41,7 +41,7 @@ Partial Public Class HireViewModelCollection
             For Each nextEntry In Reply.ModelList
                 'Create the associated view model and add it to the collection
                 'Note: This must be a scalar field its lookup otherwise we will have a recursive neverending loop!!!!!
-                If ClearList OrElse Not Me.VmList.Any(Function(P) P.PK = nextEntry.PK) Then
+                If ClearList OrElse Not Me.VmList.Any(Function(P) P.ID = nextEntry.ID) Then
                     ' Nothing in this loop adds to VmList itself; the new view model gets this
                     ' collection as its first argument and the expression's result is discarded.
                     ' With ClearList True there is no PK check, so a PK appearing twice in the
@@ -89,7 +89,7 @@ Partial Public Class HireViewModelCollection
             For Each nextEntry In Reply.ModelList
                 'Create the associated view model and add it to the collection
                 'Note: This must be a scalar field its lookup otherwise we will have a recursive neverending loop!!!!!
-                If ClearList OrElse Not Me.VmList.Any(Function(P) P.PK = nextEntry.PK) Then
+                If ClearList OrElse Not Me.VmList.Any(Function(P) P.ID = nextEntry.ID) Then
                     ' The PK check runs only when the list was kept; a cleared list takes every
                     ' entry in the reply, repeated PKs included. Each entry is fully initialised
                     ' before the next one is checked.
@@ -133,7 +133,7 @@ Partial Public Class HireViewModelCollection
             For Each nextEntry In Reply.ModelList
                 'Create the associated view model and add it to the collection
                 'Note: This must be a scalar field its lookup otherwise we will have a recursive neverending loop!!!!!
-                If ClearList OrElse Not Me.VmList.Any(Function(P) P.PK = nextEntry.PK) Then
+                If ClearList OrElse Not Me.VmList.Any(Function(P) P.ID = nextEntry.ID) Then
                     ' Skipping existing PKs applies only when ClearList is False. An empty
                     ' ModelList adds nothing and still returns a new ServerReplyContext.
                     Await New HireViewModel(Me, True, Nothing, New LKHireViewModel With {.LKHireModel = nextEntry}, False).InitialiseDataloadAsync()
@@ -179,7 +179,7 @@ Partial Public Class HireViewModelCollection
             For Each nextEntry In Reply.ModelList
                 'Create the associated view model and add it to the collection
                 'Note: This must be a scalar field its lookup otherwise we will have a recursive neverending loop!!!!!
-                If ClearList OrElse Not Me.VmList.Any(Function(P) P.PK = nextEntry.PK) Then
+                If ClearList OrElse Not Me.VmList.Any(Function(P) P.ID = nextEntry.ID) Then
                     ' With ClearList False, hires already present by PK are skipped, so this
                     ' lookup can be merged into a list filled by the other lookups without
                     ' repeating entries.

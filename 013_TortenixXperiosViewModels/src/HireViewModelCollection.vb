@@ -695,7 +695,7 @@ Partial Public Class HireViewModelCollection
 
                 For Each vmModel In ServerReply.ModelList
                     'Only append if not in list already
-                    If ClearList OrElse Not VmList.Any(Function(check) check.ModelGuid = vmModel.HireID) Then
+                    If ClearList OrElse Not VmList.Any(Function(check) check.ID = vmModel.HireID) Then
                         ' The new HireViewModel is not stored here. It receives this collection as
                         ' its first argument, and only its InitialiseDataloadAsync is awaited.
                         ' Hires are loaded one after another, in reply order, never in parallel.

@@ -135,7 +135,7 @@ Public Class InsightCompiler
                     ' loading.
                     ms.Seek(0, SeekOrigin.Begin)
 
-                    Dim assembly = AssemblyLoadContext.Default.LoadFromStream(ms)
+                    Dim assembly = System.Reflection.Assembly.Load(ms.ToArray())
 
                     For Each ReportObject As InsightReportBase In ReportList
                         ' The generated source declares no namespace, so "__" plus the report name
@@ -525,7 +525,7 @@ Public Class InsightCompiler
             ' are read from the declared types AreaBase, SubArea and DisplayObject.
             If AreaProperty.PropertyType.BaseType Is GetType(BaseFormula) Then
 
-                Dim AreaFormula As Tortenix.Xperios.Core.BaseFormula = CType(GetType(AreaBase).GetProperty(AreaProperty.Name).GetValue(Area, Nothing), Tortenix.Xperios.Core.BaseFormula)
+                Dim AreaFormula As BaseFormula = CType(GetType(AreaBase).GetProperty(AreaProperty.Name).GetValue(Area, Nothing), BaseFormula)
 
                 WriteFormula(ReportName, Area.Name, AreaProperty.Name, AreaFormula.DataType, AreaFormula.FormulaText)
 
@@ -538,19 +538,19 @@ Public Class InsightCompiler
             For Each SubAreaProperty As PropertyInfo In GetType(SubArea).GetProperties()
                 If SubAreaProperty.PropertyType.BaseType Is GetType(BaseFormula) Then
 
-                    Dim SubAreaFormula As Tortenix.Xperios.Core.BaseFormula = CType(GetType(SubArea).GetProperty(SubAreaProperty.Name).GetValue(SubAreaItem, Nothing), Tortenix.Xperios.Core.BaseFormula)
+                    Dim SubAreaFormula As BaseFormula = CType(GetType(SubArea).GetProperty(SubAreaProperty.Name).GetValue(SubAreaItem, Nothing), BaseFormula)
                     WriteFormula(ReportName, SubAreaItem.Name, SubAreaProperty.Name, SubAreaFormula.DataType, SubAreaFormula.FormulaText)
 
                 End If
             Next
 
             'DisplayObject Property
-            For Each DisplayObjectItem As Tortenix.Xperios.Core.DisplayObject In SubAreaItem.DisplayObjects
+            For Each DisplayObjectItem As DisplayObject In SubAreaItem.DisplayObjects
 
                 For Each DisplayObjectProperty As PropertyInfo In GetType(DisplayObject).GetProperties()
                     If DisplayObjectProperty.PropertyType.BaseType Is GetType(BaseFormula) Then
 
-                        Dim DislayObjectFormula As Tortenix.Xperios.Core.BaseFormula = CType(GetType(DisplayObject).GetProperty(DisplayObjectProperty.Name).GetValue(DisplayObjectItem, Nothing), Tortenix.Xperios.Core.BaseFormula)
+                        Dim DislayObjectFormula As BaseFormula = CType(GetType(DisplayObject).GetProperty(DisplayObjectProperty.Name).GetValue(DisplayObjectItem, Nothing), BaseFormula)
 
                         WriteFormula(ReportName, DisplayObjectItem.Name, DisplayObjectProperty.Name, DislayObjectFormula.DataType, DislayObjectFormula.FormulaText)
 
@@ -681,7 +681,7 @@ Public Class InsightCompiler
 
     Private Sub WriteAreaFieldCode(ByVal Area As AreaBase)
         For Each SubAreaItem As SubArea In Area.SubAreas
-            For Each DisplayObject As Tortenix.Xperios.Core.DisplayObject In SubAreaItem.DisplayObjects
+            For Each DisplayObject As DisplayObject In SubAreaItem.DisplayObjects
 
                 Select Case DisplayObject.DisplayObjectType
                     Case DisplayObjectTypeEnum.SummaryField
@@ -763,7 +763,7 @@ Public Class InsightCompiler
 
     Private Sub FindSubReport(ByVal Area As AreaBase)
         For Each SubAreaItem As SubArea In Area.SubAreas
-            For Each DisplayObject As Tortenix.Xperios.Core.DisplayObject In SubAreaItem.DisplayObjects
+            For Each DisplayObject As DisplayObject In SubAreaItem.DisplayObjects
 
                 Select Case DisplayObject.DisplayObjectType
 

@@ -1353,14 +1353,14 @@ CreatePagesAtLevelOne:
 				For ShapeIDX As Integer = 0 To Me.ShapeDrawings.Count - 1
 					If Me.ShapeDrawings(ShapeIDX).DisplayShape.BottomSubArea = vSubArea.Name Then
 						If TypeOf Me.ShapeDrawings(ShapeIDX).InsightRenderObject Is InsightRenderLine Then
-							CType(Me.ShapeDrawings(ShapeIDX).InsightRenderObject, InsightRenderLine).Y2 = vPagePosition - Me.ShapeDrawings(ShapeIDX).VerticalOffset + Me.ShapeDrawings(ShapeIDX).DisplayShape.BottomVertOffset - Me.Design.TopMargin - Segment.Details.Item(0).Item(Segment.Report.EvaluateClassInstance)
+							CType(Me.ShapeDrawings(ShapeIDX).InsightRenderObject, InsightRenderLine).Y2 = vPagePosition - Me.ShapeDrawings(ShapeIDX).VerticalOffset + Me.ShapeDrawings(ShapeIDX).DisplayShape.BottomVertOffset - Me.Design.TopMargin - Segment.Details.Item(0).VisibleHeight(Segment.Report.EvaluateClassInstance)
 						Else
-							CType(Me.ShapeDrawings(ShapeIDX).InsightRenderObject, InsightRenderRectangle).Height = vPagePosition - Me.ShapeDrawings(ShapeIDX).VerticalOffset - Me.Design.TopMargin + Me.ShapeDrawings(ShapeIDX).DisplayShape.BottomVertOffset - Segment.Details.Item(0).Item(Segment.Report.EvaluateClassInstance)
+							CType(Me.ShapeDrawings(ShapeIDX).InsightRenderObject, InsightRenderRectangle).Height = vPagePosition - Me.ShapeDrawings(ShapeIDX).VerticalOffset - Me.Design.TopMargin + Me.ShapeDrawings(ShapeIDX).DisplayShape.BottomVertOffset - Segment.Details.Item(0).VisibleHeight(Segment.Report.EvaluateClassInstance)
 						End If
 						DrawnShapes.Add(Me.ShapeDrawings(ShapeIDX))
 					End If
 				Next
-				ySubAreaOffset = ySubAreaOffset + vSubArea.Item(Segment.Report.EvaluateClassInstance, CType(vSubArea.Parent, AreaBase).DataRow)
+				ySubAreaOffset = ySubAreaOffset + vSubArea.VisibleHeight(Segment.Report.EvaluateClassInstance, CType(vSubArea.Parent, AreaBase).DataRow)
 			Next
 		End If
 
@@ -1408,7 +1408,7 @@ CreatePagesAtLevelOne:
 						Catch
 						End Try
 					Next
-					ySubAreaOffset = ySubAreaOffset + vSubArea.Item(Segment.Report.EvaluateClassInstance, CType(vSubArea.Parent, AreaBase).DataRow)
+					ySubAreaOffset = ySubAreaOffset + vSubArea.VisibleHeight(Segment.Report.EvaluateClassInstance, CType(vSubArea.Parent, AreaBase).DataRow)
 				Next
 				ClearFollowingDuplicationValues(Level)
 			Else
@@ -1428,7 +1428,7 @@ CreatePagesAtLevelOne:
 						Catch
 						End Try
 					Next
-					ySubAreaOffset = ySubAreaOffset + SubArea.Item(Segment.Report.EvaluateClassInstance, CType(SubArea.Parent, AreaBase).DataRow)
+					ySubAreaOffset = ySubAreaOffset + SubArea.VisibleHeight(Segment.Report.EvaluateClassInstance, CType(SubArea.Parent, AreaBase).DataRow)
 				Next
 			End If
 
@@ -1660,7 +1660,7 @@ CreatePagesAtLevelOne:
 						NewInsightRenderLine.Left = Me.Design.LeftMargin + Me.ShapeDrawings(ShapeIDX).HorizontalOffset
 						InsightRenderPage.Children.Add(NewInsightRenderLine)
 						Me.ShapeDrawings.Item(ShapeIDX).InsightRenderObject = NewInsightRenderLine
-						Me.ShapeDrawings.Item(ShapeIDX).VerticalOffset = Report.PageHeader.Item(Report.EvaluateClassInstance, Report.PageHeader.DataRow)
+						Me.ShapeDrawings.Item(ShapeIDX).VerticalOffset = Report.PageHeader.VisibleHeight(Report.EvaluateClassInstance, Report.PageHeader.DataRow)
 					Else
 						Dim NewInsightRenderRectangle As New InsightRenderRectangle
 						NewInsightRenderRectangle.Fill = CType(Me.ShapeDrawings(ShapeIDX).InsightRenderObject, InsightRenderRectangle).Fill
@@ -1674,7 +1674,7 @@ CreatePagesAtLevelOne:
 						NewInsightRenderRectangle.RadiusY = CType(Me.ShapeDrawings(ShapeIDX).InsightRenderObject, InsightRenderRectangle).RadiusY
 						InsightRenderPage.Children.Add(NewInsightRenderRectangle)
 						Me.ShapeDrawings.Item(ShapeIDX).InsightRenderObject = NewInsightRenderRectangle
-						Me.ShapeDrawings.Item(ShapeIDX).VerticalOffset = Me.Report.PageHeader.Item(Me.Report.EvaluateClassInstance, Me.Report.PageHeader.DataRow)
+						Me.ShapeDrawings.Item(ShapeIDX).VerticalOffset = Me.Report.PageHeader.VisibleHeight(Me.Report.EvaluateClassInstance, Me.Report.PageHeader.DataRow)
 					End If
 				End If
 			Next
@@ -2029,7 +2029,7 @@ CreatePagesAtLevelOne:
 						End If
 						Dim TotalHeight As Integer = 0
 						For Each Text As String In FieldData.ToString.Split(Chr(13))
-							Dim CellSize As VisualSize = Tortenix.Xperios.Core.InsightFunctions.GetTextSize(Text, DField.FontFamilyName, DField.FontSize, DField.FontStyle, DField.FontWeight)
+							Dim CellSize As VisualSize = InsightFunctions.GetTextSize(Text, DField.FontFamilyName, DField.FontSize, DField.FontStyle, DField.FontWeight)
 							TotalHeight += CellSize.Height * (((CellSize.Width - 1) \ RowWidth) + 1)
 						Next
 						If DField.Height > TotalHeight Then TotalHeight = DField.Height
@@ -2227,7 +2227,7 @@ CreatePagesAtLevelOne:
 				End If
 				Dim TotalHeight As Integer = 0
 				For Each Text As String In Me.GetFieldEvaluatedData(Field, Area.DataRow).ToString.Split(Chr(13))
-					Dim CellSize As VisualSize = Tortenix.Xperios.Core.InsightFunctions.GetTextSize(Text, Field.FontFamilyName, Field.FontSize, Field.FontStyle, Field.FontWeight)
+					Dim CellSize As VisualSize = InsightFunctions.GetTextSize(Text, Field.FontFamilyName, Field.FontSize, Field.FontStyle, Field.FontWeight)
 					TotalHeight += CellSize.Height * (((CellSize.Width - 1) \ RowWidth) + 1)
 				Next
 				If Field.Height > TotalHeight Then TotalHeight = Field.Height
@@ -2513,7 +2513,7 @@ CreatePagesAtLevelOne:
 	''' and computes its value over the segment it refers to.
 	''' </summary>
 	Public Function SummaryFieldCallBack(ByVal Segment As SegmentBase, ByVal SummaryFieldName As String) As Double
-		Dim SummaryField As SummaryField = Tortenix.Xperios.Core.InsightFunctions.FindDisplayObject(Segment.Report, SummaryFieldName)
+		Dim SummaryField As SummaryField = InsightFunctions.FindDisplayObject(Segment.Report, SummaryFieldName)
 		Return Me.GetBandSummary(FindSummaryFieldSegment(Segment, SummaryField), SummaryField)
 	End Function
 
@@ -2839,14 +2839,14 @@ NextDetailField:
 	''' Builds an SVG style attribute. Sizes are in points here, while the canvas font uses
 	''' pixels. ExtractColour drops any alpha from Foreground.
 	''' </summary>
-	Private Function SVGGetTextStyle(ByVal FontFamilyName As String, ByVal FontSize As Single, ByVal FontStyle As TortenixCoreEnums.FontStyleEnum, ByVal FontWeight As TortenixCoreEnums.FontWeightEnum, ByVal Foreground As String, ByVal TextDecoration As Baking.TextDecorationEnum) As String
+	Private Function SVGGetTextStyle(ByVal FontFamilyName As String, ByVal FontSize As Single, ByVal FontStyle As TortenixCoreEnums.FontStyleEnum, ByVal FontWeight As TortenixCoreEnums.FontWeightEnum, ByVal Foreground As String, ByVal TextDecoration As TextDecorationEnum) As String
 		Dim Style As String = "style=""font-family: " & FontFamilyName & ";" &
 							vbTab & "font-size: " & FontSize & "pt;" &
 							vbTab & " fill:" & Me.ExtractColour(Foreground)
 		Select Case TextDecoration
-			Case Baking.TextDecorationEnum.Underline
+			Case TextDecorationEnum.Underline
 				Style = Style & ";" & vbTab & "text-decoration:underline"
-			Case Baking.TextDecorationEnum.Strikethrough
+			Case TextDecorationEnum.Strikethrough
 				Style = Style & ";" & vbTab & "text-decoration:line-through"
 			Case Else
 		End Select

@@ -1,7 +1,7 @@
 Imports System.Threading.Tasks
 Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Models
-Imports TortenixCoreEnums = Tortenix.Xperios.Core.CoreEnums
+Imports TortenixCoreEnums = Tortenix.Xperios.Core.TortenixCoreEnums
 Imports Tortenix.Xperios.DataProxy
 Imports System.ComponentModel
 

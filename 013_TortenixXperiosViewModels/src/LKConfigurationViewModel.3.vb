@@ -742,7 +742,7 @@ Partial Public Class LKConfigurationViewModel
                     Return "Eire"
                 Case LKConfigurationModel.EducationSystemEnum.USA
                     Return "USA"
-                Case LKConfigurationModel.EducationSystemEnum.NorthernIreland
+                Case LKConfigurationModel.EducationSystemEnum.NI
                     Return "Northern Ireland"
                 Case Else
                     Return ""
@@ -1042,11 +1042,11 @@ Partial Public Class LKConfigurationViewModel
 
             ' Codes other than Mixed, Adult or Child, including 0, format as "".
             Select Case Me.EducationMode
-                Case LKConfigurationModel.EducationModeEnum.Mixed
+                Case LKConfigurationModel.EducationModeEnum.MixedMode
                     Return "Mixed Mode"
-                Case LKConfigurationModel.EducationModeEnum.Adult
+                Case LKConfigurationModel.EducationModeEnum.AdultMode
                     Return "Adult Mode"
-                Case LKConfigurationModel.EducationModeEnum.Child
+                Case LKConfigurationModel.EducationModeEnum.ChildMode
                     Return "Child Mode"
                 Case Else
                     Return ""

@@ -26,7 +26,7 @@ Public Class LKMessageContentTemplateViewModelCollection
                             If XperiosViewModel.IncludeArchive Then
                                 Return lstLK.Take(XperiosViewModel.LookupTakeNo)
                             Else
-                                Return lstLK.Where(Function(x) Not x.Archived).Take(XperiosViewModel.LookupTakeNo)
+                                Return lstLK.Where(Function(x) Not x.Archive).Take(XperiosViewModel.LookupTakeNo)
                             End If
                         Else
                             ' This fallback is used only when GetFilteredLKList returns Nothing.
@@ -35,7 +35,7 @@ Public Class LKMessageContentTemplateViewModelCollection
                             If XperiosViewModel.IncludeArchive Then
                                 Return (From x In VMLK Where x.MessageContentTemplateDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(XperiosViewModel.LookupTakeNo)
                             Else
-                                Return (From x In VMLK Where x.MessageContentTemplateDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso Not x.Archived).Take(XperiosViewModel.LookupTakeNo)
+                                Return (From x In VMLK Where x.MessageContentTemplateDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso Not x.Archive).Take(XperiosViewModel.LookupTakeNo)
                             End If
                         End If
                     End If

@@ -29,11 +29,11 @@ Partial Public Class NonWorkingTimeViewModel
           .Archive = Me.Archive
           }
 
-      Await NonWorkingTimeProxy.UpdateNonWorkingTimeToSyncAsync(blnIgnoreChanges:=True, NonWorkingTimeModel:=TempItemModel)
+      Await NonWorkingTimeProxy.UpdateNonWorkingTimeToSyncAsync(RecordInSync:=True, NonWorkingTimeModel:=TempItemModel)
 
     ElseIf Me.ItemModel.WasDeleted() Then
 
-      Await NonWorkingTimeProxy.DeleteNonWorkingTimeToSyncAsync(blnIgnoreChanges:=True, NonWorkingTime:=Me.NonWorkingTime)
+      Await NonWorkingTimeProxy.DeleteNonWorkingTimeToSyncAsync(RecordInSync:=True, NonWorkingTime:=Me.NonWorkingTime)
     End If
 
   End Function

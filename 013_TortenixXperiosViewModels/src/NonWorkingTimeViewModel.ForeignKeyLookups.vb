@@ -106,4 +106,44 @@ Partial Public Class NonWorkingTimeViewModel
         End Set
     End Property
 
+    Public ReadOnly Property AcademicYear_DisplayName As String
+        Get
+            If Bootstrapper.IsDesignMode Then
+                Return "(DisplayName)"
+            Else
+                ' Nothing when no lookup entry is linked or loaded.
+                Return AcademicYear_AcademicYearLK?.DisplayName
+            End If
+        End Get
+    End Property
+
+    Public ReadOnly Property LeaveType_DisplayName As String
+        Get
+            If Bootstrapper.IsDesignMode Then
+                Return "(DisplayName)"
+            Else
+                ' Nothing when no lookup entry is linked or loaded.
+                Return LeaveType_LeaveTypeLK?.DisplayName
+            End If
+        End Get
+    End Property
+
+    Public ReadOnly Property ServiceType_DisplayName As String
+        Get
+            If Bootstrapper.IsDesignMode Then
+                Return "(DisplayName)"
+            Else
+                ' Nothing when no lookup entry is linked or loaded.
+                Return ServiceType_ServiceTypeLK?.DisplayName
+            End If
+        End Get
+    End Property
+
+    Public Async Function EnsureContactID_ContactLKLoadedAsync() As Task
+        ' With no contact nothing is read; on an unsuccessful reply the previous lookup is kept.
+        If ContactID Is Nothing Then Exit Function
+        Dim Response = Await (New ContactProxy).ContactLookupItemAsync(ContactID.Value)
+        If Response.Success = True Then ContactID_ContactLK = New LKContactViewModel With {.LKContactModel = Response.Model}
+    End Function
+
 End Class

@@ -23,9 +23,9 @@ Partial Public Class NonWorkingTimeViewModelCollection
             If TheReply.Success = False Then Return TheReply.ToServerReplyContext
 
             For Each ThisLookup As LKNonWorkingTimeModel In TheReply.ModelList
-                ' In append mode, an entry whose NonWorkingTimeID is already listed is skipped. In
+                ' In append mode, an entry whose NonWorkingTime is already listed is skipped. In
                 ' replace mode there is no check, so duplicates within one reply are not filtered.
-                If ClearList = False AndAlso VmList.Any(Function(m) m.NonWorkingTimeID = ThisLookup.NonWorkingTimeID) Then Continue For
+                If ClearList = False AndAlso VmList.Any(Function(m) m.NonWorkingTime = ThisLookup.NonWorkingTime) Then Continue For
                 ' Each entry is initialised and awaited before the next one starts, so entries
                 ' load one at a time in reply order.
                 Await New NonWorkingTimeViewModel(Me, True, Nothing, New LKNonWorkingTimeViewModel With {.LKNonWorkingTimeModel = ThisLookup}, False).InitialiseDataloadAsync()
@@ -48,7 +48,7 @@ Partial Public Class NonWorkingTimeViewModelCollection
             If TheReply.Success = False Then Return TheReply.ToServerReplyContext
 
             For Each ThisLookup As LKNonWorkingTimeModel In TheReply.ModelList
-                If ClearList = False AndAlso VmList.Any(Function(m) m.NonWorkingTimeID = ThisLookup.NonWorkingTimeID) Then Continue For
+                If ClearList = False AndAlso VmList.Any(Function(m) m.NonWorkingTime = ThisLookup.NonWorkingTime) Then Continue For
                 Await New NonWorkingTimeViewModel(Me, True, Nothing, New LKNonWorkingTimeViewModel With {.LKNonWorkingTimeModel = ThisLookup}, False).InitialiseDataloadAsync()
             Next
 
@@ -68,7 +68,7 @@ Partial Public Class NonWorkingTimeViewModelCollection
             If TheReply.Success = False Then Return TheReply.ToServerReplyContext
 
             For Each ThisLookup As LKNonWorkingTimeModel In TheReply.ModelList
-                If ClearList = False AndAlso VmList.Any(Function(m) m.NonWorkingTimeID = ThisLookup.NonWorkingTimeID) Then Continue For
+                If ClearList = False AndAlso VmList.Any(Function(m) m.NonWorkingTime = ThisLookup.NonWorkingTime) Then Continue For
                 Await New NonWorkingTimeViewModel(Me, True, Nothing, New LKNonWorkingTimeViewModel With {.LKNonWorkingTimeModel = ThisLookup}, False).InitialiseDataloadAsync()
             Next
 
@@ -88,7 +88,7 @@ Partial Public Class NonWorkingTimeViewModelCollection
             If TheReply.Success = False Then Return TheReply.ToServerReplyContext
 
             For Each ThisLookup As LKNonWorkingTimeModel In TheReply.ModelList
-                If ClearList = False AndAlso VmList.Any(Function(m) m.NonWorkingTimeID = ThisLookup.NonWorkingTimeID) Then Continue For
+                If ClearList = False AndAlso VmList.Any(Function(m) m.NonWorkingTime = ThisLookup.NonWorkingTime) Then Continue For
                 Await New NonWorkingTimeViewModel(Me, True, Nothing, New LKNonWorkingTimeViewModel With {.LKNonWorkingTimeModel = ThisLookup}, False).InitialiseDataloadAsync()
             Next
 

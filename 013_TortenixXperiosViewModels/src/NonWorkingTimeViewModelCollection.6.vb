@@ -48,14 +48,14 @@ Partial Public Class NonWorkingTimeViewModelCollection
     End Function
 
     ''' <summary>
-    ''' Entries are matched on ItemID, so calling this again updates items instead of
+    ''' Entries are matched on NonWorkingTime, so calling this again updates items instead of
     ''' duplicating them. Items missing from ItemList stay in VmList, and no change events are
     ''' raised here.
     ''' </summary>
     Public Async Function LoadDependantListAsync(ItemList As System.Collections.Generic.List(Of NonWorkingTimeModel)) As Task
         Dim VMItem As NonWorkingTimeViewModel
         For Each Item In ItemList
-            VMItem = (From i In Me.VmList Where CBool(i.ItemID = Item.ID)).FirstOrDefault
+            VMItem = (From i In Me.VmList Where CBool(i.NonWorkingTime = Item.NonWorkingTime)).FirstOrDefault
             If VMItem Is Nothing Then
                 VMItem = New NonWorkingTimeViewModel(Me, True, Item)
             Else

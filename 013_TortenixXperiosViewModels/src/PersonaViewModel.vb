@@ -464,7 +464,7 @@ Public Class PersonaViewModel
                         End If
                     Else
                         If LKPersonaViewModelCollection IsNot Nothing AndAlso LKPersonaViewModelCollection.VMLK IsNot Nothing Then
-                            Dim vm = LKPersonaViewModelCollection.VMLK.Where(Function(x) x.Persona = Me.Persona).FirstOrDefault
+                            Dim vm = LKPersonaViewModelCollection.VMLK.Where(Function(x) x.ID = Me.Persona).FirstOrDefault
                             If vm IsNot Nothing Then
                                 vm.LKPersonaModel = _LKReply.Model
                             End If
@@ -478,7 +478,7 @@ Public Class PersonaViewModel
             ' collection was given.
             Dim vm As LKPersonaViewModel = Nothing
             If LKPersonaViewModelCollection IsNot Nothing Then
-                vm = LKPersonaViewModelCollection.VMLK.Where(Function(x) x.Persona = Me.Persona).FirstOrDefault
+                vm = LKPersonaViewModelCollection.VMLK.Where(Function(x) x.ID = Me.Persona).FirstOrDefault
                 Dim Model = vm.LKPersonaModel
                 LKPersonaViewModelCollection.VMLK.Remove(vm)
                 If LKPersonaViewModelCollection.VMFilteredLK.Count = 0 Then

@@ -314,7 +314,7 @@ Public Class ProcessHireActivityViewModel
   End Function
 
 
-  Public Overrides Async Function SaveAssignAsync(ByVal PupilActivityViewModelCollection As PupilActivityViewModelCollection) As Task(Of ServerReplyContext)
+  Public Overrides Async Function SaveAssignAsync(ByVal PupilActivityViewModelCollection As IPupilActivityViewModelCollection) As Task(Of ServerReplyContext)
 
     ' The argument is not used. The collection held by this view model is what the base class
     ' saves.

@@ -108,6 +108,8 @@ Public MustInherit Class ProcessPupilActivityViewModel
         Recalculate
         Offer
         CreateInvoice
+        ' The activity dialogs' spelling of adding a new activity.
+        Create = AddActivity
     End Enum
 
 End Class

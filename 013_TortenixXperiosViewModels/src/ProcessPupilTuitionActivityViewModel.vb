@@ -155,7 +155,7 @@ Public Class ProcessPupilTuitionActivityViewModel
     ''' When a pupil activity is set, only the tuition applicant is saved and the method returns
     ''' early. The sibling diary loop below runs only when PupilActivityViewModel is Nothing.
     ''' </summary>
-    Public Async Overrides Function SaveAssignAsync(PupilActivityViewModelCollection As PupilActivityViewModelCollection) As Task(Of ServerReplyContext)
+    Public Async Overrides Function SaveAssignAsync(PupilActivityViewModelCollection As IPupilActivityViewModelCollection) As Task(Of ServerReplyContext)
         If (Me.PupilActivityViewModel IsNot Nothing) Then
             Dim _Result As ServerReplyContext = Await Me.TuitionApplicantViewModel.SaveContextAsync()
             If (_Result.Success = False) Then Return _Result

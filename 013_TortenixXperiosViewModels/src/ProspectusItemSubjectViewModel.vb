@@ -496,7 +496,7 @@ Partial Public Class ProspectusItemSubjectViewModel
         Get
             Dim userDefinedValue As String = ""
 
-            If UserGetLabelDsc(NameOf(Subject_Archive), userDefinedValue) Then Return userDefinedValue
+            If UserGetLabelDsc("Subject_Archive", userDefinedValue) Then Return userDefinedValue
             Return XperiosLanguage.GetLanguageString("Archive", "Archive")
         End Get
     End Property
@@ -505,7 +505,7 @@ Partial Public Class ProspectusItemSubjectViewModel
 #Region "Column Visible"
     Public ReadOnly Property Subject_Archive_Visible As Boolean
         Get
-            Select Case Me.UserCodeCheckVisibility(NameOf(Subject_Archive))
+            Select Case Me.UserCodeCheckVisibility("Subject_Archive")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show

@@ -94,7 +94,7 @@ Partial Public Class ProspectusItemViewModel
 
                 ' A frequency of None hides LinkedToTerms for Equipment, so it is also forced
                 ' off to match.
-                If Frequency = ServiceTypeModel.FrequencyEnum.None Then
+                If Frequency = ProspectusItemModel.FrequencyEnum.None Then
                     LinkedToTerms = False
                 End If
 
@@ -196,7 +196,7 @@ Partial Public Class ProspectusItemViewModel
                 If ServiceType_ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Tuition Then
                     Return TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                 End If
-                If Frequency = ServiceTypeModel.FrequencyEnum.Daily OrElse Frequency = ServiceTypeModel.FrequencyEnum.Hourly Then
+                If Frequency = ProspectusItemModel.FrequencyEnum.Daily OrElse Frequency = ProspectusItemModel.FrequencyEnum.Hourly Then
                     Return TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                 End If
                 Return TortenixCoreEnums.CheckVisibilityEnum.Hide
@@ -219,7 +219,7 @@ Partial Public Class ProspectusItemViewModel
                 If ServiceType_ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Equipment Then
                     ' For Equipment, LinkedToTerms appears only once a frequency is chosen.
                     ' Other categories defer to the default rule.
-                    If Frequency <> ServiceTypeModel.FrequencyEnum.None Then
+                    If Frequency <> ProspectusItemModel.FrequencyEnum.None Then
                         Return TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Else
                         Return TortenixCoreEnums.CheckVisibilityEnum.Hide

@@ -64,7 +64,7 @@ Partial Public Class ProspectusItemViewModelCollection
         ' These notifications are raised even when no item is current, so the display still
         ' follows the new mode.
         RaisePropertyChanged(NameOf(NoProspectusItems))
-        RaisePropertyChanged(NameOf(DisplayTemplate))
+        RaisePropertyChanged("DisplayTemplate")
 
         MyBase.ViewModeChanged()
     End Sub

@@ -64,7 +64,7 @@ Partial Public Class ProspectusItemViewModelCollection
                 RaisePropertyChanged(NameOf(PageVisible))
                 RaisePropertyChanged(NameOf(SubjectsVisible))
                 RaisePropertyChanged(NameOf(LanguagesVisible))
-                RaisePropertyChanged(NameOf(DisplayTemplate))
+                RaisePropertyChanged("DisplayTemplate")
             End If
         End If
         ' These notifications run for every selection, including Nothing and deleted items, so
@@ -72,7 +72,7 @@ Partial Public Class ProspectusItemViewModelCollection
         RaisePropertyChanged(NameOf(PageVisible))
         RaisePropertyChanged(NameOf(SubjectsVisible))
         RaisePropertyChanged(NameOf(LanguagesVisible))
-        RaisePropertyChanged(NameOf(DisplayTemplate))
+        RaisePropertyChanged("DisplayTemplate")
         Return Await MyBase.CurrentListViewModelChangedAsync(Value)
     End Function
 

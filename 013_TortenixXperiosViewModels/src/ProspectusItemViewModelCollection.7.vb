@@ -48,7 +48,7 @@ Partial Public Class ProspectusItemViewModelCollection
             VmList = New NotifyingList(Of ProspectusItemViewModel)
             ' Items in other languages are skipped; if none match, the list stays empty.
             For Each item In Response.ModelList.Where(Function(x) x.Language = XperiosViewModel.CurrentConfiguration.Language)
-                Dim prospectusitemcat As New ProspectusItemViewModel(Me, True, , New LKProspectusItemViewModel With {.LKProspectusItemModel = item})
+                Dim prospectusitemcat As New ProspectusItemViewModel(Me, True, Nothing, New LKProspectusItemViewModel With {.LKProspectusItemModel = item})
             Next
         End If
         ' Runs on failure too, when VmList has not been replaced.
@@ -70,7 +70,7 @@ Partial Public Class ProspectusItemViewModelCollection
         If Response.Success Then
             VmList = New NotifyingList(Of ProspectusItemViewModel)
             For Each item In Response.ModelList.Where(Function(x) x.Language = XperiosViewModel.CurrentConfiguration.Language)
-                Dim prospectusitemcat As New ProspectusItemViewModel(Me, True, , New LKProspectusItemViewModel With {.LKProspectusItemModel = item})
+                Dim prospectusitemcat As New ProspectusItemViewModel(Me, True, Nothing, New LKProspectusItemViewModel With {.LKProspectusItemModel = item})
             Next
         End If
         RefreshCollectionList()

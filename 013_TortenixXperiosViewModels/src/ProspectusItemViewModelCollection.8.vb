@@ -15,7 +15,7 @@ Partial Public Class ProspectusItemViewModelCollection
                 _RC.SetError(_ModelRC.ErrorContext)
                 Return _RC
             End If
-            Dim vm As New ProspectusItemViewModel(Me, True, , New LKProspectusItemViewModel With {.LKProspectusItemModel = _ModelRC.Model})
+            Dim vm As New ProspectusItemViewModel(Me, True, Nothing, New LKProspectusItemViewModel With {.LKProspectusItemModel = _ModelRC.Model})
             Await vm.InitialiseDataloadAsync
             _RC.ReplyObject = vm
             Await SetCurrentListItemAsync(vm)
@@ -31,7 +31,7 @@ Partial Public Class ProspectusItemViewModelCollection
                 Return _Reply.ToServerReplyContext()
             End If
             For Each pm In _Reply.ModelList
-                Dim vm As New ProspectusItemViewModel(Me, True, , New LKProspectusItemViewModel With {.LKProspectusItemModel = pm})
+                Dim vm As New ProspectusItemViewModel(Me, True, Nothing, New LKProspectusItemViewModel With {.LKProspectusItemModel = pm})
                 Await vm.InitialiseDataloadAsync()
             Next
         End Using
@@ -50,7 +50,7 @@ Partial Public Class ProspectusItemViewModelCollection
                 If ClearList = False Then
                     If Me.VmList.Any(Function(x) x.LKProspectusItemModel.Equals(pm)) Then Continue For
                 End If
-                Dim vm As New ProspectusItemViewModel(Me, True, , New LKProspectusItemViewModel With {.LKProspectusItemModel = pm})
+                Dim vm As New ProspectusItemViewModel(Me, True, Nothing, New LKProspectusItemViewModel With {.LKProspectusItemModel = pm})
                 Await vm.InitialiseDataloadAsync()
             Next
             Return New ServerReplyContext
@@ -68,7 +68,7 @@ Partial Public Class ProspectusItemViewModelCollection
                 If ClearList = False Then
                     If Me.VmList.Any(Function(x) x.LKProspectusItemModel.Equals(pm)) Then Continue For
                 End If
-                Dim vm As New ProspectusItemViewModel(Me, True, , New LKProspectusItemViewModel With {.LKProspectusItemModel = pm})
+                Dim vm As New ProspectusItemViewModel(Me, True, Nothing, New LKProspectusItemViewModel With {.LKProspectusItemModel = pm})
                 Await vm.InitialiseDataloadAsync()
             Next
             Return New ServerReplyContext

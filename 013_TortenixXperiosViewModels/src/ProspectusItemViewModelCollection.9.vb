@@ -39,7 +39,7 @@ Partial Public Class ProspectusItemViewModelCollection
                         ' The ItemID check runs only when appending; on a full reload every
                         ' model in the reply is used, including repeated IDs.
                         If ClearList = False Then
-                            If Me.VmList.Any(Function(ctr) ctr.ItemID = model.ItemID) Then
+                            If Me.VmList.Any(Function(ctr) ctr.ID = model.ID) Then
                                 Continue For
                             End If
                         End If
@@ -78,7 +78,7 @@ Partial Public Class ProspectusItemViewModelCollection
                 If .Success Then
                     For Each model In .ModelList
                         If ClearList = False Then
-                            If Me.VmList.Any(Function(ctr) ctr.ItemID = model.ItemID) Then
+                            If Me.VmList.Any(Function(ctr) ctr.ID = model.ID) Then
                                 Continue For
                             End If
                         End If
@@ -112,7 +112,7 @@ Partial Public Class ProspectusItemViewModelCollection
                 If .Success Then
                     For Each model In .ModelList
                         If ClearList = False Then
-                            If Me.VmList.Any(Function(ctr) ctr.ItemID = model.ItemID) Then
+                            If Me.VmList.Any(Function(ctr) ctr.ID = model.ID) Then
                                 Continue For
                             End If
                         End If
@@ -146,7 +146,7 @@ Partial Public Class ProspectusItemViewModelCollection
                 If .Success Then
                     For Each model In .ModelList
                         If ClearList = False Then
-                            If Me.VmList.Any(Function(ctr) ctr.ItemID = model.ItemID) Then
+                            If Me.VmList.Any(Function(ctr) ctr.ID = model.ID) Then
                                 Continue For
                             End If
                         End If

@@ -1167,7 +1167,7 @@ Partial Public Class ProspectusViewModel
         End Set
     End Property
 
-    Public Overrides ReadOnly Property IconColour As TortenixCoreEnums.StandardColoursEnum
+    Public ReadOnly Property IconColour As TortenixCoreEnums.StandardColoursEnum
         Get
             ' Without a lookup entry a fixed contrast colour is used; otherwise the colour comes
             ' from the lookup. Assignable changes re-raise this property.

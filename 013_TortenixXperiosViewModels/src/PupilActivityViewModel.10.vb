@@ -35,8 +35,8 @@ Partial Public MustInherit Class PupilActivityViewModel
             ' The events are raised only after ActivityLK is replaced, so the available list
             ' and the display name are recomputed against the new values.
             RaisePropertyChanged(NameOf(AvailableActivityLK))
-            RaisePropertyChanged(NameOf(Activity_DisplayName))
-            RaisePropertyChanged(NameOf(Activity_DisplayName))
+            RaisePropertyChanged("Activity_DisplayName")
+            RaisePropertyChanged("Activity_DisplayName")
 
             'Fetch Subsidy Lookup
             Dim xSubsidyModelReply As ServerLKModelListReplyContext(Of LKSubsidyModel) = Await New SubsidyProxy().SubsidyLookupAsync("").ConfigureAwait(False)
@@ -51,8 +51,8 @@ Partial Public MustInherit Class PupilActivityViewModel
                 SubsidyLK = New List(Of LKSubsidyViewModel)
             End If
             RaisePropertyChanged(NameOf(AvailableSubsidyLK))
-            RaisePropertyChanged(NameOf(Subsidy_DisplayName))
-            RaisePropertyChanged(NameOf(Subsidy_DisplayName))
+            RaisePropertyChanged("Subsidy_DisplayName")
+            RaisePropertyChanged("Subsidy_DisplayName")
 
             'Fetch LeaveReason Lookup
             Dim xLeaveReasonModelReply As ServerLKModelListReplyContext(Of LKLeaveReasonModel) = Await New LeaveReasonProxy().LeaveReasonLookupAsync("").ConfigureAwait(False)
@@ -67,8 +67,8 @@ Partial Public MustInherit Class PupilActivityViewModel
                 LeaveReasonLK = New List(Of LKLeaveReasonViewModel)
             End If
             RaisePropertyChanged(NameOf(AvailableLeaveReasonLK))
-            RaisePropertyChanged(NameOf(LeaveReason_DisplayName))
-            RaisePropertyChanged(NameOf(LeaveReason_DisplayName))
+            RaisePropertyChanged("LeaveReason_DisplayName")
+            RaisePropertyChanged("LeaveReason_DisplayName")
 
             'Fetch DiscountCode Lookup
             Dim xDiscountCodeModelReply As ServerLKModelListReplyContext(Of LKDiscountCodeModel) = Await New DiscountCodeProxy().DiscountCodeLookupAsync("").ConfigureAwait(False)
@@ -83,8 +83,8 @@ Partial Public MustInherit Class PupilActivityViewModel
                 DiscountCodeLK = New List(Of LKDiscountCodeViewModel)
             End If
             RaisePropertyChanged(NameOf(AvailableDiscountCodeLK))
-            RaisePropertyChanged(NameOf(DiscountCode_DisplayName))
-            RaisePropertyChanged(NameOf(DiscountCodeID_DisplayName))
+            RaisePropertyChanged("DiscountCode_DisplayName")
+            RaisePropertyChanged("DiscountCodeID_DisplayName")
 
             'Fetch Bursary Lookup
             Dim xBursaryModelReply As ServerLKModelListReplyContext(Of LKBursaryModel) = Await New BursaryProxy().BursaryLookupAsync("").ConfigureAwait(False)
@@ -101,9 +101,9 @@ Partial Public MustInherit Class PupilActivityViewModel
             ' Any further property whose display name reads from BursaryLK needs its own event
             ' here too, or it keeps showing the text from before the load.
             RaisePropertyChanged(NameOf(AvailableBursaryLK))
-            RaisePropertyChanged(NameOf(Bursary_DisplayName))
-            RaisePropertyChanged(NameOf(Bursary1_DisplayName))
-            RaisePropertyChanged(NameOf(Bursary2_DisplayName))
+            RaisePropertyChanged("Bursary_DisplayName")
+            RaisePropertyChanged("Bursary1_DisplayName")
+            RaisePropertyChanged("Bursary2_DisplayName")
 
             'Fetch VATCode Lookup
             Dim xVATCodeModelReply As ServerLKModelListReplyContext(Of LKVATCodeModel) = Await New VATCodeProxy().VATCodeLookupAsync("").ConfigureAwait(False)
@@ -118,8 +118,8 @@ Partial Public MustInherit Class PupilActivityViewModel
                 VATCodeLK = New List(Of LKVATCodeViewModel)
             End If
             RaisePropertyChanged(NameOf(AvailableVATCodeLK))
-            RaisePropertyChanged(NameOf(VATCode_DisplayName))
-            RaisePropertyChanged(NameOf(VATCode_DisplayName))
+            RaisePropertyChanged("VATCode_DisplayName")
+            RaisePropertyChanged("VATCode_DisplayName")
 
             'Fetch InterestSource Lookup
             Dim xInterestSourceModelReply As ServerLKModelListReplyContext(Of LKInterestSourceModel) = Await New InterestSourceProxy().InterestSourceLookupAsync("").ConfigureAwait(False)
@@ -134,8 +134,8 @@ Partial Public MustInherit Class PupilActivityViewModel
                 InterestSourceLK = New List(Of LKInterestSourceViewModel)
             End If
             RaisePropertyChanged(NameOf(AvailableInterestSourceLK))
-            RaisePropertyChanged(NameOf(InterestSource_DisplayName))
-            RaisePropertyChanged(NameOf(InterestSource_DisplayName))
+            RaisePropertyChanged("InterestSource_DisplayName")
+            RaisePropertyChanged("InterestSource_DisplayName")
 
             'Fetch TortenixForm Lookup
             Dim xTortenixFormModelReply As ServerLKModelListReplyContext(Of LKTortenixFormModel) = Await New TortenixFormProxy().TortenixFormLookupAsync("").ConfigureAwait(False)
@@ -152,8 +152,8 @@ Partial Public MustInherit Class PupilActivityViewModel
             ' The events are raised only after TortenixFormLK is replaced, so the available
             ' list and both form display names are recomputed against the new values.
             RaisePropertyChanged(NameOf(AvailableTortenixFormLK))
-            RaisePropertyChanged(NameOf(TortenixForm_DisplayName))
-            RaisePropertyChanged(NameOf(AdditionalInformationForm_DisplayName))
+            RaisePropertyChanged("TortenixForm_DisplayName")
+            RaisePropertyChanged("AdditionalInformationForm_DisplayName")
 
             'Fetch ServiceType Lookup
             Dim xServiceTypeModelReply As ServerLKModelListReplyContext(Of LKServiceTypeModel) = Await New ServiceTypeProxy().ServiceTypeLookupAsync("").ConfigureAwait(False)
@@ -170,8 +170,8 @@ Partial Public MustInherit Class PupilActivityViewModel
             ' The events are raised only after ServiceTypeLK is replaced, so the available
             ' list and the display names refresh against the new values.
             RaisePropertyChanged(NameOf(AvailableServiceTypeLK))
-            RaisePropertyChanged(NameOf(ServiceType_DisplayName))
-            RaisePropertyChanged(NameOf(AdditionalInformationForm_DisplayName))
+            RaisePropertyChanged("ServiceType_DisplayName")
+            RaisePropertyChanged("AdditionalInformationForm_DisplayName")
 
             ' True only means no call threw. A lookup whose reply was not successful is still
             ' counted here, as an empty list.

@@ -171,7 +171,7 @@ Partial Public MustInherit Class PupilActivityViewModel
         Get
             ' This returns 0 when the enrolment has no academic year or the parent has no year
             ' lookup.
-            Return If(AcademicYear IsNot Nothing AndAlso ParentCollection.AcademicYearLK IsNot Nothing, ParentCollection.AcademicYearLK.Where(Function(prb) prb.AcademicYear = Me.AcademicYear).FirstOrDefault.AcademicYearNo, 0)
+            Return If(AcademicYear IsNot Nothing AndAlso ParentCollection.AcademicYearLK IsNot Nothing, ParentCollection.AcademicYearLK.Where(Function(prb) prb.ID = Me.AcademicYear).FirstOrDefault.AcademicYearNo, 0)
         End Get
     End Property
 

@@ -217,7 +217,7 @@ Partial Public MustInherit Class PupilActivityViewModel
 
             ' Nothing when the term is not among AvailableAcademicYearTermLK, which also leaves
             ' AcademicYearTermDsc empty.
-            Return AvailableAcademicYearTermLK.Where(Function(prq) prq.AcademicYearTerm = CalculationAcademicYearTerm).FirstOrDefault
+            Return AvailableAcademicYearTermLK.Where(Function(prq) prq.ID = CalculationAcademicYearTerm).FirstOrDefault
 
         End Get
 

@@ -157,7 +157,7 @@ Partial Public Class PupilActivityViewModelCollection
                             ' screen it is loaded from the server. A load failure aborts the
                             ' whole run.
                             If taViewModel.HireViewModel Is Nothing Then
-                                Dim svResponse As ServerReplyContext = Await taViewModel.LoadAssociatedLookupHireAsync()
+                                Dim svResponse As ServerReplyContext = Await taViewModel.LoadHireViewModelAsync()
                                 If Not svResponse.Success Then
                                     usc.AbortScreenUpdate()
                                     BaseViewModel.DisplayErrorMessage("Get Hire Record", svResponse.ErrorContext, True, Nothing)

@@ -109,7 +109,7 @@ Partial Public Class PupilActivityViewModelCollection
     ''' This function will send a message to us, once it has been recieved and processed then 
     ''' the queue should call the <see cref="RecieveMessageAsync"/> function.
     ''' </summary>
-    Public Overrides Async Function SendMessageAsync(ByVal CommunicationMode As CommunicationsViewModel.CommunicationModeEnum) As Task
+    Public Async Function SendMessageAsync(ByVal CommunicationMode As CommunicationsViewModel.CommunicationModeEnum) As Task
 
         Dim ComsVM As CommunicationsViewModel
 

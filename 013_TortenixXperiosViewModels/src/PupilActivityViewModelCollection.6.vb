@@ -90,7 +90,7 @@ Partial Public Class PupilActivityViewModelCollection
 
             For Each LKDiaryeventItem As LKEventDelegateModel In ServerModelRCDiaryEvent.ModelList
 
-                If Not (From item In Me.VmList Where item.ID = LKDiaryeventItem.EventDelegateID).Any Then
+                If Not (From item In Me.VmList Where item.ID = LKDiaryeventItem.ID).Any Then
 
 
                 End If
@@ -122,7 +122,7 @@ Partial Public Class PupilActivityViewModelCollection
                 For Each LKModel In LKList.ModelList
                     ' The check covers every item in VmList, whatever its kind, so an ID
                     ' already held by any activity is skipped.
-                    If Not (From VM In Me.VmList Where VM.ID = LKModel.AuditionApplicantID).Any Then
+                    If Not (From VM In Me.VmList Where VM.ID = LKModel.ID).Any Then
                         Dim LKViewModel = New LKAuditionApplicantViewModel With {.LKAuditionApplicantModel = LKModel}
                         Dim VM = New AuditionApplicantViewModel(Me, True, Nothing, LKViewModel, False)
                     End If
@@ -134,7 +134,7 @@ Partial Public Class PupilActivityViewModelCollection
             Dim LKList = Await EventDelegateProxy.EventDelegateLookupByPupilIDAsync(PupilID)
             If LKList.Success Then
                 For Each LKModel In LKList.ModelList
-                    If Not (From VM In Me.VmList Where VM.ID = LKModel.EventDelegateID).Any Then
+                    If Not (From VM In Me.VmList Where VM.ID = LKModel.ID).Any Then
                         Dim LKViewModel = New LKEventDelegateViewModel With {.LKEventDelegateModel = LKModel}
                         Dim VM = New EventDelegateViewModel(Me, True, Nothing, LKViewModel, False)
                     End If
@@ -146,7 +146,7 @@ Partial Public Class PupilActivityViewModelCollection
             Dim LKListExamSessionApplicant = Await ExamSessionApplicantProxy.ExamSessionApplicantLookupByPupilIDAsync(PupilID)
             If LKListExamSessionApplicant.Success Then
                 For Each LKModel In LKListExamSessionApplicant.ModelList
-                    If Not (From VM In Me.VmList Where VM.ID = LKModel.ExamSessionApplicantID).Any Then
+                    If Not (From VM In Me.VmList Where VM.ID = LKModel.ID).Any Then
                         Dim LKViewModel = New LKExamSessionApplicantViewModel With {.LKExamSessionApplicantModel = LKModel}
                         Dim VM = New ExamSessionApplicantViewModel(Me, True, Nothing, LKViewModel, False)
                     End If
@@ -158,7 +158,7 @@ Partial Public Class PupilActivityViewModelCollection
             Dim LKStudyMemberList = Await StudyMemberProxy.StudyMemberLookupByPupilIDAsync(PupilID)
             If LKStudyMemberList.Success Then
                 For Each LKModel In LKStudyMemberList.ModelList
-                    If Not (From VM In Me.VmList Where VM.ID = LKModel.StudyMemberID).Any Then
+                    If Not (From VM In Me.VmList Where VM.ID = LKModel.ID).Any Then
                         Dim LKViewModel = New LKStudyMemberViewModel With {.LKStudyMemberModel = LKModel}
                         Dim VM = New StudyMemberViewModel(Me, True, Nothing, LKViewModel, False)
                     End If
@@ -170,7 +170,7 @@ Partial Public Class PupilActivityViewModelCollection
             Dim LKGroupMemberList = Await GroupMemberProxy.GroupMemberLookupByPupilIDAsync(PupilID)
             If LKGroupMemberList.Success Then
                 For Each LKModel In LKGroupMemberList.ModelList
-                    If Not (From VM In Me.VmList Where VM.ID = LKModel.StudyMemberID).Any Then
+                    If Not (From VM In Me.VmList Where VM.ID = LKModel.ID).Any Then
                         ' The LK view model is given after construction, because the
                         ' constructor receives Nothing in that slot.
                         Dim VM = New GroupMemberViewModel(Me, True, Nothing, Nothing, False)
@@ -184,7 +184,7 @@ Partial Public Class PupilActivityViewModelCollection
             Dim LKTuitionList = Await TuitionApplicantProxy.TuitionApplicantLookupByPupilIDAsync(PupilID)
             If LKTuitionList.Success Then
                 For Each LKModel In LKTuitionList.ModelList
-                    If Not (From VM In Me.VmList Where VM.ID = LKModel.TuitionApplicantID).Any Then
+                    If Not (From VM In Me.VmList Where VM.ID = LKModel.ID).Any Then
                         ' As with group members, the LK view model is set after construction
                         ' rather than passed in.
                         Dim VM = New TuitionApplicantViewModel(Me, True, Nothing, Nothing, False)

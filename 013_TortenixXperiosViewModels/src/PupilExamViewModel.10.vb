@@ -88,7 +88,7 @@ Partial Public Class PupilExamViewModel
 
         ' The flag is set before any fetch starts, so a second call during loading skips both
         ' fetches, and a failed fetch is never retried on this instance.
-        If Not Me.LookupsLoaded() Then
+        If Not Me.LookupsLoaded Then
             Me.LookupsLoaded = True
 
             ' With ConfigureAwait(False) the rest of this block may resume on a thread-pool

@@ -693,7 +693,7 @@ Partial Public Class PupilExamViewModel
         Get
             ' The key is the option's member name, so a custom rule must use
             ' "PupilID_BeenInCare_No" exactly.
-            Select Case UserCodeCheckVisibility(NameOf(PupilID_BeenInCare_No))
+            Select Case UserCodeCheckVisibility("PupilID_BeenInCare_No")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -711,7 +711,7 @@ Partial Public Class PupilExamViewModel
             ' The key is the member name spelt as it stands,
             ' "PupilID_BeenInCare_PerferNotToSay". A custom rule under any other spelling will
             ' not match.
-            Select Case UserCodeCheckVisibility(NameOf(PupilID_BeenInCare_PerferNotToSay))
+            Select Case UserCodeCheckVisibility("PupilID_BeenInCare_PerferNotToSay")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -728,7 +728,7 @@ Partial Public Class PupilExamViewModel
         Get
             ' The key is "PupilID_BeenInCare_Yes". As with the other options, only a Hide rule
             ' hides it.
-            Select Case UserCodeCheckVisibility(NameOf(PupilID_BeenInCare_Yes))
+            Select Case UserCodeCheckVisibility("PupilID_BeenInCare_Yes")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show

@@ -177,14 +177,14 @@ Partial Public Class PupilExamViewModel
             Dim Label As String = ""
             ' NameOf(PupilID_Archive) keys this label and the visibility below to the Archive
             ' property's name, so both must keep matching it.
-            If Not UserGetLabelDsc(NameOf(PupilID_Archive), Label) Then Label = XperiosLanguage.GetLanguageString("Archive", "Archive")
+            If Not UserGetLabelDsc("PupilID_Archive", Label) Then Label = XperiosLanguage.GetLanguageString("Archive", "Archive")
             Return Label
         End Get
     End Property
 
     Public ReadOnly Property PupilID_Archive_Visible As Boolean
         Get
-            Select Case UserCodeCheckVisibility(NameOf(PupilID_Archive))
+            Select Case UserCodeCheckVisibility("PupilID_Archive")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified

@@ -622,7 +622,7 @@ Partial Public Class PupilViewModel
     Public ReadOnly Property Disability1_Archive_Label As String
         Get
             Dim result = ""
-            If Me.UserGetLabelDsc(NameOf(Disability1_Archive), result) = False Then
+            If Me.UserGetLabelDsc("Disability1_Archive", result) = False Then
                 ' Every disability archive slot uses the one language key "Archive". A per-slot
                 ' user label is still keyed by the slot's own property name.
                 result = XperiosLanguage.GetLanguageString("Archive", "Archive")
@@ -638,7 +638,7 @@ Partial Public Class PupilViewModel
     ''' </summary>
     Public ReadOnly Property Disability1_Archive_Visible As Boolean
         Get
-            Select Case UserCodeCheckVisibility(NameOf(Disability1_Archive))
+            Select Case UserCodeCheckVisibility("Disability1_Archive")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -706,7 +706,7 @@ Partial Public Class PupilViewModel
     Public ReadOnly Property Disability2_Archive_Label As String
         Get
             Dim result = ""
-            If Me.UserGetLabelDsc(NameOf(Disability2_Archive), result) = False Then
+            If Me.UserGetLabelDsc("Disability2_Archive", result) = False Then
                 result = XperiosLanguage.GetLanguageString("Archive", "Archive")
             End If
             Return result
@@ -716,7 +716,7 @@ Partial Public Class PupilViewModel
 #Region "Disability2_Archive_Visible"
     Public ReadOnly Property Disability2_Archive_Visible As Boolean
         Get
-            Select Case UserCodeCheckVisibility(NameOf(Disability2_Archive))
+            Select Case UserCodeCheckVisibility("Disability2_Archive")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -784,7 +784,7 @@ Partial Public Class PupilViewModel
     Public ReadOnly Property Disability3_Archive_Label As String
         Get
             Dim result = ""
-            If Me.UserGetLabelDsc(NameOf(Disability3_Archive), result) = False Then
+            If Me.UserGetLabelDsc("Disability3_Archive", result) = False Then
                 result = XperiosLanguage.GetLanguageString("Archive", "Archive")
             End If
             Return result
@@ -794,7 +794,7 @@ Partial Public Class PupilViewModel
 #Region "Disability3_Archive_Visible"
     Public ReadOnly Property Disability3_Archive_Visible As Boolean
         Get
-            Select Case UserCodeCheckVisibility(NameOf(Disability3_Archive))
+            Select Case UserCodeCheckVisibility("Disability3_Archive")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -862,7 +862,7 @@ Partial Public Class PupilViewModel
     Public ReadOnly Property Disability4_Archive_Label As String
         Get
             Dim result = ""
-            If Me.UserGetLabelDsc(NameOf(Disability4_Archive), result) = False Then
+            If Me.UserGetLabelDsc("Disability4_Archive", result) = False Then
                 result = XperiosLanguage.GetLanguageString("Archive", "Archive")
             End If
             Return result
@@ -872,7 +872,7 @@ Partial Public Class PupilViewModel
 #Region "Disability4_Archive_Visible"
     Public ReadOnly Property Disability4_Archive_Visible As Boolean
         Get
-            Select Case UserCodeCheckVisibility(NameOf(Disability4_Archive))
+            Select Case UserCodeCheckVisibility("Disability4_Archive")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -940,7 +940,7 @@ Partial Public Class PupilViewModel
     Public ReadOnly Property Disability5_Archive_Label As String
         Get
             Dim result = ""
-            If Me.UserGetLabelDsc(NameOf(Disability5_Archive), result) = False Then
+            If Me.UserGetLabelDsc("Disability5_Archive", result) = False Then
                 result = XperiosLanguage.GetLanguageString("Archive", "Archive")
             End If
             Return result
@@ -950,7 +950,7 @@ Partial Public Class PupilViewModel
 #Region "Disability5_Archive_Visible"
     Public ReadOnly Property Disability5_Archive_Visible As Boolean
         Get
-            Select Case UserCodeCheckVisibility(NameOf(Disability5_Archive))
+            Select Case UserCodeCheckVisibility("Disability5_Archive")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -1018,7 +1018,7 @@ Partial Public Class PupilViewModel
     Public ReadOnly Property Disability6_Archive_Label As String
         Get
             Dim result = ""
-            If Me.UserGetLabelDsc(NameOf(Disability6_Archive), result) = False Then
+            If Me.UserGetLabelDsc("Disability6_Archive", result) = False Then
                 result = XperiosLanguage.GetLanguageString("Archive", "Archive")
             End If
             Return result
@@ -1028,7 +1028,7 @@ Partial Public Class PupilViewModel
 #Region "Disability6_Archive_Visible"
     Public ReadOnly Property Disability6_Archive_Visible As Boolean
         Get
-            Select Case UserCodeCheckVisibility(NameOf(Disability6_Archive))
+            Select Case UserCodeCheckVisibility("Disability6_Archive")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show

@@ -394,7 +394,7 @@ Partial Public Class PupilViewModel
 #End Region
 
 #Region "CRUD behaviours"
-    Public Overrides Function AfterSaveItemAsync() As Task(Of ServerReplyContext)
+    Public Function AfterSaveItemAsync() As Task(Of ServerReplyContext)
         ' Once the contact has saved, the flyin panel closes, the mode returns to MaintainPupil
         ' and the toolbar is rebuilt to match the new mode.
         AddHandler ContactViewModel.AfterSave, Sub()
@@ -409,7 +409,7 @@ Partial Public Class PupilViewModel
     End Function
 
     'New Item cancelled and returned to ViewMode
-    Public Overrides Function AfterCancelNewItemAsync() As Task
+    Public Function AfterCancelNewItemAsync() As Task
         ' The toolbar is refreshed after the contact's cancel, so the buttons reflect the state
         ' after cancelling.
         AddHandler ContactViewModel.AfterCancel, Sub() RefreshToolbar()
@@ -417,7 +417,7 @@ Partial Public Class PupilViewModel
     End Function
 
     'Item refreshed
-    Public Overrides Function AfterRefreshItemAsync() As Task(Of ServerReplyContext)
+    Public Function AfterRefreshItemAsync() As Task(Of ServerReplyContext)
         AddHandler ContactViewModel.AfterRefresh, Sub() RefreshToolbar()
         Return MyBase.AfterRefreshItemAsync
     End Function

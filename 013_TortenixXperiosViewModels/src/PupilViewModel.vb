@@ -48,7 +48,7 @@ Partial Public Class PupilViewModel
     Private m_PupilActivityLoaded As Boolean
     Private m_ApplicantsLoaded As Boolean
 
-    Private m_NationalityCode_NationalityCodeLK As Nationality
+    Private m_NationalityCode_NationalityCodeLK As Zendevio.Models.Culture.Nationality
     Private m_AuditionApplicantViewModelCollection As AuditionApplicantViewModelCollection
     Private m_EventDelegateViewModelCollection As EventDelegateViewModelCollection
     Private m_ExamSessionApplicantViewModelCollection As ExamSessionApplicantViewModelCollection

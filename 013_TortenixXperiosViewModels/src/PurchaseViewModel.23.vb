@@ -539,7 +539,7 @@ Partial Public Class PurchaseViewModel
 
             ' Each option is keyed by NameOf its own member name, so each option can be hidden
             ' separately from the BeenInCare field as a whole.
-            Select Case UserCodeCheckVisibility(NameOf(PupilID_BeenInCare_No))
+            Select Case UserCodeCheckVisibility("PupilID_BeenInCare_No")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -557,7 +557,7 @@ Partial Public Class PurchaseViewModel
     Public Overloads ReadOnly Property PupilID_BeenInCare_PerferNotToSay_Visible As Boolean
         Get
 
-            Select Case UserCodeCheckVisibility(NameOf(PupilID_BeenInCare_PerferNotToSay))
+            Select Case UserCodeCheckVisibility("PupilID_BeenInCare_PerferNotToSay")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -575,7 +575,7 @@ Partial Public Class PurchaseViewModel
     Public Overloads ReadOnly Property PupilID_BeenInCare_Yes_Visible As Boolean
         Get
 
-            Select Case UserCodeCheckVisibility(NameOf(PupilID_BeenInCare_Yes))
+            Select Case UserCodeCheckVisibility("PupilID_BeenInCare_Yes")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show

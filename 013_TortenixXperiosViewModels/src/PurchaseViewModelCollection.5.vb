@@ -19,7 +19,7 @@ Partial Public Class PurchaseViewModelCollection
 
         ' The proxy is disposed at End Using, on the early failure return as well as after the
         ' loop.
-        Using PurchaseProxy As New PurchaseProxy(Me.UseMaster, useTransaction:=False)
+        Using PurchaseProxy As New PurchaseProxy(Me.UseMaster, False)
 
             'First get a list of LKPurchaseModel matching the lookup ID
             Dim LKPurchaseListReply = Await PurchaseProxy.PurchaseLookupByDebtorAsync(Debtor)
@@ -35,17 +35,16 @@ Partial Public Class PurchaseViewModelCollection
                 ' The duplicate check runs only when the list was kept, since a cleared list holds
                 ' nothing to match.
                 If Not ClearList Then
-                    ' This scans the whole list for every returned record. If the keys are
-                    ' strings, Option Compare Text makes the match ignore case.
+                    ' This scans the whole list for every returned record.
                     If Me.VmList.Any(
-                        Function(x) CBase(x).GetModel.GetSecondaryKey = lookupModel.GetSecondaryKey
+                        Function(x) x.ID = lookupModel.ID
                         ) Then
                         Continue For
                     End If
                 End If
 
                 Dim LookupVm As New LKPurchaseViewModel() With {.LKPurchaseModel = lookupModel}
-                Dim PurchaseVm As New PurchaseViewModel(Me, getSubList:=True, updateLkVm:=Nothing, LookupVm, initialiseFromDb:=False)
+                Dim PurchaseVm As New PurchaseViewModel(Me, True, Nothing, LookupVm, False)
                 ' Loads run one after another. An exception here leaves the loop, and the Using
                 ' block still disposes the proxy.
                 Await PurchaseVm.InitialiseDataloadAsync()
@@ -68,7 +67,7 @@ Partial Public Class PurchaseViewModelCollection
 
         If ClearList Then Me.VmList.Clear()
 
-        Using PurchaseProxy As New PurchaseProxy(Me.UseMaster, useTransaction:=False)
+        Using PurchaseProxy As New PurchaseProxy(Me.UseMaster, False)
 
             'First get a list of LKPurchaseModel matching the lookup ID
             Dim LKPurchaseListReply = Await PurchaseProxy.PurchaseLookupByTerm1InvoiceLineIDAsync(Term1InvoiceLineID)
@@ -82,14 +81,14 @@ Partial Public Class PurchaseViewModelCollection
             For Each lookupModel In LKPurchaseListReply.ModelList
                 If Not ClearList Then
                     If Me.VmList.Any(
-                        Function(x) CBase(x).GetModel.GetSecondaryKey = lookupModel.GetSecondaryKey
+                        Function(x) x.ID = lookupModel.ID
                         ) Then
                         Continue For
                     End If
                 End If
 
                 Dim LookupVm As New LKPurchaseViewModel() With {.LKPurchaseModel = lookupModel}
-                Dim PurchaseVm As New PurchaseViewModel(Me, getSubList:=True, updateLkVm:=Nothing, LookupVm, initialiseFromDb:=False)
+                Dim PurchaseVm As New PurchaseViewModel(Me, True, Nothing, LookupVm, False)
                 Await PurchaseVm.InitialiseDataloadAsync()
             Next
 
@@ -109,7 +108,7 @@ Partial Public Class PurchaseViewModelCollection
 
         If ClearList Then Me.VmList.Clear()
 
-        Using PurchaseProxy As New PurchaseProxy(Me.UseMaster, useTransaction:=False)
+        Using PurchaseProxy As New PurchaseProxy(Me.UseMaster, False)
 
             'First get a list of LKPurchaseModel matching the lookup ID
             Dim LKPurchaseListReply = Await PurchaseProxy.PurchaseLookupByTerm2InvoiceLineIDAsync(Term2InvoiceLineID)
@@ -123,14 +122,14 @@ Partial Public Class PurchaseViewModelCollection
             For Each lookupModel In LKPurchaseListReply.ModelList
                 If Not ClearList Then
                     If Me.VmList.Any(
-                        Function(x) CBase(x).GetModel.GetSecondaryKey = lookupModel.GetSecondaryKey
+                        Function(x) x.ID = lookupModel.ID
                         ) Then
                         Continue For
                     End If
                 End If
 
                 Dim LookupVm As New LKPurchaseViewModel() With {.LKPurchaseModel = lookupModel}
-                Dim PurchaseVm As New PurchaseViewModel(Me, getSubList:=True, updateLkVm:=Nothing, LookupVm, initialiseFromDb:=False)
+                Dim PurchaseVm As New PurchaseViewModel(Me, True, Nothing, LookupVm, False)
                 Await PurchaseVm.InitialiseDataloadAsync()
             Next
 
@@ -151,7 +150,7 @@ Partial Public Class PurchaseViewModelCollection
 
         If ClearList Then Me.VmList.Clear()
 
-        Using PurchaseProxy As New PurchaseProxy(Me.UseMaster, useTransaction:=False)
+        Using PurchaseProxy As New PurchaseProxy(Me.UseMaster, False)
 
             'First get a list of LKPurchaseModel matching the lookup ID
             Dim LKPurchaseListReply = Await PurchaseProxy.PurchaseLookupByTerm3InvoiceLineIDAsync(Term3InvoiceLineID)
@@ -165,14 +164,14 @@ Partial Public Class PurchaseViewModelCollection
             For Each lookupModel In LKPurchaseListReply.ModelList
                 If Not ClearList Then
                     If Me.VmList.Any(
-                        Function(x) CBase(x).GetModel.GetSecondaryKey = lookupModel.GetSecondaryKey
+                        Function(x) x.ID = lookupModel.ID
                         ) Then
                         Continue For
                     End If
                 End If
 
                 Dim LookupVm As New LKPurchaseViewModel() With {.LKPurchaseModel = lookupModel}
-                Dim PurchaseVm As New PurchaseViewModel(Me, getSubList:=True, updateLkVm:=Nothing, LookupVm, initialiseFromDb:=False)
+                Dim PurchaseVm As New PurchaseViewModel(Me, True, Nothing, LookupVm, False)
                 Await PurchaseVm.InitialiseDataloadAsync()
             Next
 

@@ -28,7 +28,7 @@ Partial Public Class PurchaseViewModelCollection
             For Each _lkModel In _replyContext.ModelList
 
                 'Skip this Lookup Model if it is already in the list
-                If Not ClearList AndAlso Me.VmList.Any(Function(vm) vm.ModelID = _lkModel.ModelID) Then Continue For
+                If Not ClearList AndAlso Me.VmList.Any(Function(vm) vm.ID = _lkModel.ID) Then Continue For
                 'Create a new View Model and add it to the list.
                 Dim _vm As PurchaseViewModel = New PurchaseViewModel(Me, True, Nothing, New LKPurchaseViewModel With {.LKPurchaseModel = _lkModel}, False)
                 ' Each view model's data is awaited in turn, so entries load one at a time in
@@ -61,7 +61,7 @@ Partial Public Class PurchaseViewModelCollection
             For Each _lkModel In _replyContext.ModelList
 
                 'Skip this Lookup Model if it is already in the list
-                If Not ClearList AndAlso Me.VmList.Any(Function(vm) vm.ModelID = _lkModel.ModelID) Then Continue For
+                If Not ClearList AndAlso Me.VmList.Any(Function(vm) vm.ID = _lkModel.ID) Then Continue For
                 'Create a new View Model and add it to the list.
                 Dim _vm As PurchaseViewModel = New PurchaseViewModel(Me, True, Nothing, New LKPurchaseViewModel With {.LKPurchaseModel = _lkModel}, False)
                 Await _vm.InitialiseDataloadAsync()
@@ -90,7 +90,7 @@ Partial Public Class PurchaseViewModelCollection
             For Each _lkModel In _replyContext.ModelList
 
                 'Skip this Lookup Model if it is already in the list
-                If Not ClearList AndAlso Me.VmList.Any(Function(vm) vm.ModelID = _lkModel.ModelID) Then Continue For
+                If Not ClearList AndAlso Me.VmList.Any(Function(vm) vm.ID = _lkModel.ID) Then Continue For
                 'Create a new View Model and add it to the list.
                 Dim _vm As PurchaseViewModel = New PurchaseViewModel(Me, True, Nothing, New LKPurchaseViewModel With {.LKPurchaseModel = _lkModel}, False)
                 Await _vm.InitialiseDataloadAsync()
@@ -119,7 +119,7 @@ Partial Public Class PurchaseViewModelCollection
             For Each _lkModel In _replyContext.ModelList
 
                 'Skip this Lookup Model if it is already in the list
-                If Not ClearList AndAlso Me.VmList.Any(Function(vm) vm.ModelID = _lkModel.ModelID) Then Continue For
+                If Not ClearList AndAlso Me.VmList.Any(Function(vm) vm.ID = _lkModel.ID) Then Continue For
                 'Create a new View Model and add it to the list.
                 Dim _vm As PurchaseViewModel = New PurchaseViewModel(Me, True, Nothing, New LKPurchaseViewModel With {.LKPurchaseModel = _lkModel}, False)
                 Await _vm.InitialiseDataloadAsync()

@@ -571,7 +571,7 @@ Public Class RelationshipTypeViewModel
                     Else
                         If LKRelationshipTypeViewModelCollection Is Nothing Then Exit Function
                         If LKRelationshipTypeViewModelCollection.VMLK Is Nothing Then Exit Function
-                        Dim LKVM = LKRelationshipTypeViewModelCollection.VMLK.Where(Function(V) V.RelationshipType = Me.RelationshipType).FirstOrDefault
+                        Dim LKVM = LKRelationshipTypeViewModelCollection.VMLK.Where(Function(V) V.ID = Me.RelationshipType).FirstOrDefault
                         If LKVM Is Nothing Then Exit Function
                         LKVM.LKRelationshipTypeModel = SLKVM
                     End If
@@ -580,7 +580,7 @@ Public Class RelationshipTypeViewModel
         ElseIf ItemModel.WasDeleted Then
             Dim LKR As LKRelationshipTypeViewModel = Nothing
             If LKRelationshipTypeViewModelCollection IsNot Nothing Then
-                LKR = LKRelationshipTypeViewModelCollection.VMLK.Where(Function(V) V.RelationshipType = Me.RelationshipType).FirstOrDefault
+                LKR = LKRelationshipTypeViewModelCollection.VMLK.Where(Function(V) V.ID = Me.RelationshipType).FirstOrDefault
                 Dim SLKVM As LKRelationshipTypeModel = LKR.LKRelationshipTypeModel
                 LKRelationshipTypeViewModelCollection.VMLK.Remove(LKR)
                 ' After removal, the current item is cleared when the filtered list is empty;

@@ -136,7 +136,7 @@ Partial Public Class RemissionViewModel
                            ' Entries are matched on the Remission key and only the first match is
                            ' replaced; no match changes nothing.
                            Dim lkVM As LKRemissionViewModel = LKRemissionViewModelCollection.VMLK.
-                              Where(Function(f) f.Remission = Remission).
+                              Where(Function(f) f.ID = Remission).
                               FirstOrDefault
 
                            If lkVM IsNot Nothing Then
@@ -157,7 +157,7 @@ Partial Public Class RemissionViewModel
                If LKRemissionViewModelCollection IsNot Nothing Then
 
                    lkVM = LKRemissionViewModelCollection.VMLK.
-                              Where(Function(f) f.Remission = Remission).
+                              Where(Function(f) f.ID = Remission).
                               FirstOrDefault
                    Dim lkmodel = lkVM.LKRemissionModel
                    '3. Remove the record

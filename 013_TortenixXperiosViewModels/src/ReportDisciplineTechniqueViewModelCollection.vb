@@ -502,7 +502,7 @@ Public Class ReportDisciplineTechniqueViewModelCollection
         Dim ReportTechniqueLKList As ServerLKModelListReplyContext(Of LKReportTechniqueModel) = Await New ReportTechniqueProxy(Me.UseMaster).ReportTechniqueLookupAsync()
         Dim ReportTechniqueLKVMList As New List(Of LKReportTechniqueViewModel)
         If ReportTechniqueLKList.Success Then
-          For Each ReportTechniqueLK In ReportTechniqueLKList.ModelList
+          For Each ReportTechniqueLK As LKReportTechniqueModel In ReportTechniqueLKList.ModelList
             ReportTechniqueLKVMList.Add(New LKReportTechniqueViewModel() With {.LKReportTechniqueModel = ReportTechniqueLK})
           Next
           Me.ReportTechniqueLK = ReportTechniqueLKVMList

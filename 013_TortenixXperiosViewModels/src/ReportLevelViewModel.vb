@@ -810,7 +810,7 @@ Public Class ReportLevelViewModel
                 If LKReportLevelViewModelCollection.VMLK IsNot Nothing Then
                   ' An edited record is matched on the ReportLevel key. When no row matches, the
                   ' list is left unchanged.
-                  Dim ReportLevelVM As LKReportLevelViewModel = LKReportLevelViewModelCollection.VMLK.Where(Function(FirstLKVM) FirstLKVM.ReportLevel = ReportLevel).FirstOrDefault
+                  Dim ReportLevelVM As LKReportLevelViewModel = LKReportLevelViewModelCollection.VMLK.Where(Function(FirstLKVM) FirstLKVM.ID = ReportLevel).FirstOrDefault
                   If ReportLevelVM IsNot Nothing Then
                     ReportLevelVM.LKReportLevelModel = RLModel
                   End If
@@ -831,7 +831,7 @@ Public Class ReportLevelViewModel
       ' On delete the row leaves the list before the sync delete is sent. When the filtered list
       ' is then empty, the current item is cleared; otherwise the selection is reset to -1.
       If LKReportLevelViewModelCollection IsNot Nothing Then
-        VMLK = LKReportLevelViewModelCollection.VMLK.Where(Function(FirstLKVM) FirstLKVM.ReportLevel = ReportLevel).FirstOrDefault
+        VMLK = LKReportLevelViewModelCollection.VMLK.Where(Function(FirstLKVM) FirstLKVM.ID = ReportLevel).FirstOrDefault
         Dim ReportLevelList = VMLK.LKReportLevelModel 'ReportLevel List
         LKReportLevelViewModelCollection.VMLK.Remove(VMLK)
 

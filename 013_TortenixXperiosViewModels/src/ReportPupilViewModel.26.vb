@@ -42,7 +42,7 @@ Partial Public Class ReportPupilViewModel
 
 
 
-            Me.RaisePropertyChanged(NameOf(Me.ReportPeriod_DisplayName))
+            Me.RaisePropertyChanged("ReportPeriod_DisplayName")
 
 
             Dim lkTeacherLookupReplyCtx As ServerLKModelListReplyContext(Of LKTeacherModel) = Await New Tortenix.Xperios.DataProxy.TeacherProxy(Me.UseMaster, False).TeacherLookupAsync("").ConfigureAwait(False)
@@ -59,7 +59,7 @@ Partial Public Class ReportPupilViewModel
 
             Me.RaisePropertyChanged(NameOf(Me.AvailableTeacherLK))
 
-            Me.RaisePropertyChanged(NameOf(Me.ReportTeacherID_DisplayName))
+            Me.RaisePropertyChanged("ReportTeacherID_DisplayName")
         End If
 
 

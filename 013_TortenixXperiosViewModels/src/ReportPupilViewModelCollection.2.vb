@@ -25,7 +25,7 @@ Partial Public Class ReportPupilViewModelCollection
             Else
                 'Loop Models
                 For Each aLKReportPupilModel In aPinnedServerReplyContext.ModelList
-                    If ClearList OrElse Not Me.VmList.Any(Function(p) p.LKReportPupilID = aLKReportPupilModel.LKReportPupilID) Then
+                    If ClearList OrElse Not Me.VmList.Any(Function(p) p.ID = aLKReportPupilModel.ID) Then
                         'Create ViewMid
                         Dim aReportPupilViewModel As New ReportPupilViewModel(Me, True, Nothing, New LKReportPupilViewModel With {.LKReportPupilModel = aLKReportPupilModel}, False)
 
@@ -62,7 +62,7 @@ Partial Public Class ReportPupilViewModelCollection
             Else
                 'Loop Models
                 For Each aLKReportPupilModel In aPinnedServerReplyContext.ModelList
-                    If ClearList OrElse Not Me.VmList.Any(Function(p) p.LKReportPupilID = aLKReportPupilModel.LKReportPupilID) Then
+                    If ClearList OrElse Not Me.VmList.Any(Function(p) p.ID = aLKReportPupilModel.ID) Then
                         'Create ViewMid
                         Dim aReportPupilViewModel As New ReportPupilViewModel(Me, True, Nothing, New LKReportPupilViewModel With {.LKReportPupilModel = aLKReportPupilModel}, False)
 
@@ -99,7 +99,7 @@ Partial Public Class ReportPupilViewModelCollection
             Else
                 'Loop Models
                 For Each aLKReportPupilModel In aPinnedServerReplyContext.ModelList
-                    If ClearList OrElse Not Me.VmList.Any(Function(p) p.LKReportPupilID = aLKReportPupilModel.LKReportPupilID) Then
+                    If ClearList OrElse Not Me.VmList.Any(Function(p) p.ID = aLKReportPupilModel.ID) Then
                         'Create ViewMid
                         Dim aReportPupilViewModel As New ReportPupilViewModel(Me, True, Nothing, New LKReportPupilViewModel With {.LKReportPupilModel = aLKReportPupilModel}, False)
 
@@ -136,7 +136,7 @@ Partial Public Class ReportPupilViewModelCollection
             Else
                 'Loop Models
                 For Each aLKReportPupilModel In aPinnedServerReplyContext.ModelList
-                    If ClearList OrElse Not Me.VmList.Any(Function(p) p.LKReportPupilID = aLKReportPupilModel.LKReportPupilID) Then
+                    If ClearList OrElse Not Me.VmList.Any(Function(p) p.ID = aLKReportPupilModel.ID) Then
                         'Create ViewMid
                         Dim aReportPupilViewModel As New ReportPupilViewModel(Me, True, Nothing, New LKReportPupilViewModel With {.LKReportPupilModel = aLKReportPupilModel}, False)
 

@@ -41,7 +41,7 @@ Partial Public Class ReportPupilViewModelCollection
         For Each Model In ItemList
             ' Items are matched by entID, so a record already present gets its model replaced
             ' instead of a second item.
-            Dim Vm As ReportPupilViewModel = Me.VmList.Where(Function(x) x.entID = Model.entID).FirstOrDefault
+            Dim Vm As ReportPupilViewModel = Me.VmList.Where(Function(x) x.ID = Model.ReportPupil).FirstOrDefault
             If Vm Is Nothing Then
                 Vm = New ReportPupilViewModel(Me, True, Model, Nothing, False)
             Else

@@ -272,7 +272,7 @@ Partial Public Class ReportPupilViewModelCollection
                 ' When appending to an existing list, entries whose ID is already present are
                 ' skipped so that repeated loads for the same applicant do not add the same item
                 ' twice.
-                If ClearList = False AndAlso Me.VmList.Any(Function(x) x.LKReportPupilID = ReportPupilModel.LKReportPupil_ID) Then Continue For
+                If ClearList = False AndAlso Me.VmList.Any(Function(x) x.ID = ReportPupilModel.ID) Then Continue For
                 Dim NewVM = New ReportPupilViewModel(Me, True, Nothing, New LKReportPupilViewModel With {.LKReportPupilModel = ReportPupilModel}, False)
                 Dim NewReply = Await NewVM.InitialiseDataloadAsync
             Next

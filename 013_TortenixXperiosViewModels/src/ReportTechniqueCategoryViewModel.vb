@@ -267,7 +267,7 @@ Partial Public Class ReportTechniqueCategoryViewModel
 						If LKReportTechniqueCategoryViewModelCollection Is Nothing OrElse LKReportTechniqueCategoryViewModelCollection.VMLK Is Nothing Then
 							Exit Function
 						End If
-						Dim LKViewModel = LKReportTechniqueCategoryViewModelCollection.VMLK.Where(Function(x As LKReportTechniqueCategoryViewModel) x.ReportTechniqueCategory = ReportTechniqueCategory).FirstOrDefault
+						Dim LKViewModel = LKReportTechniqueCategoryViewModelCollection.VMLK.Where(Function(x As LKReportTechniqueCategoryViewModel) x.ID = ReportTechniqueCategory).FirstOrDefault
 						If LKViewModel IsNot Nothing Then
 							' LK record has been updated
 							LKViewModel.LKReportTechniqueCategoryModel = new_lk_model
@@ -278,7 +278,7 @@ Partial Public Class ReportTechniqueCategoryViewModel
 		ElseIf ItemModel.WasDeleted Then
 			Dim lkvm As LKReportTechniqueCategoryViewModel = Nothing
 			If LKReportTechniqueCategoryViewModelCollection IsNot Nothing Then
-				lkvm = LKReportTechniqueCategoryViewModelCollection.VMLK.Where(Function(x As LKReportTechniqueCategoryViewModel) x.ReportTechniqueCategory = ReportTechniqueCategory).FirstOrDefault
+				lkvm = LKReportTechniqueCategoryViewModelCollection.VMLK.Where(Function(x As LKReportTechniqueCategoryViewModel) x.ID = ReportTechniqueCategory).FirstOrDefault
 				Dim lkm = lkvm.LKReportTechniqueCategoryModel
 				LKReportTechniqueCategoryViewModelCollection.VMLK.Remove(lkvm)
 				' After the removal, the current entry is cleared when the filtered list is

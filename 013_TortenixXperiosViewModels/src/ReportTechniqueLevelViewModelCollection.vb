@@ -369,7 +369,7 @@ Public Class ReportTechniqueLevelViewModelCollection
             If srvReply.Success() = True Then
                 ' The new item has no ItemModel, only a lookup model, and it becomes the current
                 ' list item.
-                Dim NewItem As New ReportTechniqueLevelViewModel(Me, True, , New LKReportTechniqueLevelViewModel With {.LKReportTechniqueLevelModel = srvReply.Model})
+                Dim NewItem As New ReportTechniqueLevelViewModel(Me, True, Nothing, New LKReportTechniqueLevelViewModel With {.LKReportTechniqueLevelModel = srvReply.Model})
                 Await NewItem.InitialiseDataloadAsync()
                 LkReply.ReplyObject = NewItem
                 Await Me.SetCurrentListItemAsync(NewItem)

@@ -107,7 +107,7 @@ Partial Public Class ReportTechniqueViewModel
                     RaisePropertyChanged(NameOf(ReportTechniqueCategory))
                     ' The category lookup is raised as well, so bound category descriptions follow
                     ' the new key.
-                    RaisePropertyChanged(NameOf(ReportTechniqueCategory_ReportTechniqueCategoryLK))
+                    RaisePropertyChanged("ReportTechniqueCategory_ReportTechniqueCategoryLK")
                 End If
                 PropertyModified(NameOf([ReportTechniqueCategory]), OldValue, True)
             End If
@@ -515,7 +515,7 @@ Partial Public Class ReportTechniqueViewModel
         For Each ReportTechniqueLevel In Me.ReportTechniqueLevelViewModelCollection.VmList
             ' Only lookup entries whose ReportLevel matches a linked row are marked. This uses the
             ' level collection's own ReportLevelLK list, not ReportLevelLK on this view model.
-            Me.ReportTechniqueLevelViewModelCollection.ReportLevelLK.Where(Function(R) R.ReportLevel = ReportTechniqueLevel.ReportLevel).FirstOrDefault.IsSelected = True
+            Me.ReportTechniqueLevelViewModelCollection.ReportLevelLK.Where(Function(R) R.ID = ReportTechniqueLevel.ReportLevel).FirstOrDefault.IsSelected = True
         Next
 
         For Each ReportLevelvmLK In Me.ReportTechniqueLevelViewModelCollection.ReportLevelLK
@@ -525,7 +525,7 @@ Partial Public Class ReportTechniqueViewModel
         Next
 
         RaisePropertyChanged(NameOf(AvailableReportTechniqueCategoryLK))
-        RaisePropertyChanged(NameOf([ReportTechniqueCategory_ReportTechniqueCategoryLK]))
+        RaisePropertyChanged("ReportTechniqueCategory_ReportTechniqueCategoryLK")
 
         Return MyBase.AfterGetItemAsync()
     End Function

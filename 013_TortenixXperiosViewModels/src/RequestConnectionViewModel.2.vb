@@ -875,7 +875,7 @@ Partial Public Class RequestConnectionViewModel
                     ' In View mode, visibility depends on whether PupilID has a value, so it
                     ' is refreshed with the value.
                     RaisePropertyChanged(NameOf(PupilID_Visible))
-                    RaisePropertyChanged(NameOf(PupilID_PupilIDLK))
+                    RaisePropertyChanged("PupilID_PupilIDLK")
                 End If
                 ' Runs even when the pupil did not change.
                 ItemModel.MarkAsModified()

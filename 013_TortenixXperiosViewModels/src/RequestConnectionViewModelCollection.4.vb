@@ -28,9 +28,9 @@ Partial Public Class RequestConnectionViewModelCollection
 
                 'Only add the item if it's not already in the list....
                 If Not ClearList Then
-                    ' Duplicates are matched on TransactionID only. The check scans the whole list
+                    ' Duplicates are matched on ID only. The check scans the whole list
                     ' for every model, so the cost grows with list size times reply size.
-                    If Me.VmList.Any(Function(e) e.TransactionID = Model.TransactionID) Then
+                    If Me.VmList.Any(Function(e) e.ID = Model.ID) Then
                         Continue For
                     End If
                 End If
@@ -62,7 +62,7 @@ Partial Public Class RequestConnectionViewModelCollection
 
                 'Only add the item if it's not already in the list....
                 If Not ClearList Then
-                    If Me.VmList.Any(Function(e) e.TransactionID = Model.TransactionID) Then
+                    If Me.VmList.Any(Function(e) e.ID = Model.ID) Then
                         Continue For
                     End If
                 End If
@@ -92,7 +92,7 @@ Partial Public Class RequestConnectionViewModelCollection
 
                 'Only add the item if it's not already in the list....
                 If Not ClearList Then
-                    If Me.VmList.Any(Function(e) e.TransactionID = Model.TransactionID) Then
+                    If Me.VmList.Any(Function(e) e.ID = Model.ID) Then
                         Continue For
                     End If
                 End If
@@ -122,7 +122,7 @@ Partial Public Class RequestConnectionViewModelCollection
 
                 'Only add the item if it's not already in the list....
                 If Not ClearList Then
-                    If Me.VmList.Any(Function(e) e.TransactionID = Model.TransactionID) Then
+                    If Me.VmList.Any(Function(e) e.ID = Model.ID) Then
                         Continue For
                     End If
                 End If

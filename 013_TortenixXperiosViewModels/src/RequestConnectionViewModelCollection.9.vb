@@ -48,9 +48,9 @@ Partial Public Class RequestConnectionViewModelCollection
         Dim oVm As RequestConnectionViewModel = Nothing
 
         For Each oItem As RequestConnectionModel In ItemList
-            ' Reuses the view model whose ItemID matches, swapping in the new model rather than
+            ' Reuses the view model whose ID matches, swapping in the new model rather than
             ' creating a duplicate.
-            oVm = Me.VmList.Where(Function(vm) vm.ItemID = oItem.RequestConnectionID).FirstOrDefault
+            oVm = Me.VmList.Where(Function(vm) vm.ID = oItem.RequestConnectionID).FirstOrDefault
             If oVm Is Nothing Then
                 oVm = New RequestConnectionViewModel(Me, True, oItem, Nothing, False)
             Else

@@ -606,7 +606,7 @@ Public Class ResourceCategoryViewModel
                         End If
                     Else
                         If LKResourceCategoryViewModelCollection Is Nothing = False AndAlso LKResourceCategoryViewModelCollection.VMLK Is Nothing = False Then
-                            Dim lkvm = LKResourceCategoryViewModelCollection.VMLK.Where(Function(m) m.ResourceCategory = ResourceCategory).FirstOrDefault()
+                            Dim lkvm = LKResourceCategoryViewModelCollection.VMLK.Where(Function(m) m.ID = ResourceCategory).FirstOrDefault()
                             If lkvm Is Nothing = False Then
                                 lkvm.LKResourceCategoryModel = LKResourceCategoryModel
                             End If
@@ -622,7 +622,7 @@ Public Class ResourceCategoryViewModel
             ' After a delete, the row is removed from the list. If the filtered list is then
             ' empty, the current item is cleared, otherwise the selection is reset to -1. The
             ' offline delete runs even when no row was found.
-            If LKResourceCategoryViewModelCollection Is Nothing = False Then vmlk = LKResourceCategoryViewModelCollection.VMLK.Where(Function(m) m.ResourceCategory = ResourceCategory).FirstOrDefault()
+            If LKResourceCategoryViewModelCollection Is Nothing = False Then vmlk = LKResourceCategoryViewModelCollection.VMLK.Where(Function(m) m.ID = ResourceCategory).FirstOrDefault()
             If vmlk Is Nothing = False Then
                 Dim m = vmlk.LKResourceCategoryModel
                 LKResourceCategoryViewModelCollection.VMLK.Remove(vmlk)

@@ -529,7 +529,7 @@ Public Overrides Async Function GetItemAsync(Optional ByVal IncludeDependantsMas
                             End If
                         Else
                             If LKResourceLocationViewModelCollection IsNot Nothing AndAlso LKResourceLocationViewModelCollection.VMLK IsNot Nothing Then
-                                Dim VMLKRL = LKResourceLocationViewModelCollection.VMLK.Where(Function(f As LKResourceLocationViewModel) f.ResourceLocation = ResourceLocation).FirstOrDefault
+                                Dim VMLKRL = LKResourceLocationViewModelCollection.VMLK.Where(Function(f As LKResourceLocationViewModel) f.ID = ResourceLocation).FirstOrDefault
                                 If VMLKRL IsNot Nothing Then
                                     VMLKRL.LKResourceLocationModel = ServerReply.Model
                                 End If

@@ -908,7 +908,7 @@ Partial Public Class ResourceViewModel
     ''' <summary>
     ''' Falls back to BackgroundContrast2 when no lookup view model is present.
     ''' </summary>
-    Public Overrides ReadOnly Property IconColour As StandardColoursEnum
+    Public ReadOnly Property IconColour As StandardColoursEnum
         Get
             If LKResourceViewModel IsNot Nothing Then
                 Return LKResourceViewModel.LookupIconColour
@@ -952,7 +952,7 @@ Partial Public Class ResourceViewModel
     ''' unlisted code, including Nothing, falls back to "Equipment". With no lookup view model
     ''' there is no icon name at all.
     ''' </summary>
-    Public Overrides ReadOnly Property IconPic As String
+    Public ReadOnly Property IconPic As String
         Get
             If LKResourceViewModel Is Nothing Then Return Nothing
             Select Case LKResourceViewModel.ResourceCategoryType

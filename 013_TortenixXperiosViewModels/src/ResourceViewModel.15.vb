@@ -128,7 +128,7 @@ Partial Public Class ResourceViewModel
         End If
 
         Me.PupilActivityViewModelCollection.RefreshCollectionList(SetCurrentRecordEnum.KeepCurrent)
-        Me.PupilActivityViewModelCollection.RaisePropertyChanged(NameOf(ResourceViewModel.HiresVisible))
+        Me.PupilActivityViewModelCollection.RaisePropertyChanged("HiresVisible")
 
         ' This is set even when a load failed.
         Me.HiresLoaded = True
@@ -143,7 +143,7 @@ Partial Public Class ResourceViewModel
         End If
 
         Me.ResourceAssignmentViewModelCollection.RefreshCollectionList(SetCurrentRecordEnum.KeepCurrent)
-        Me.ResourceAssignmentViewModelCollection.RaisePropertyChanged(NameOf(ResourceViewModel.AssignmentsVisible))
+        Me.ResourceAssignmentViewModelCollection.RaisePropertyChanged("AssignmentsVisible")
         ' This is Nothing when the resource has no assignments.
         Me.ResourceAssignmentViewModelCollection.SelectedResourceAssignment = Me.ResourceAssignmentViewModelCollection.ResourceAssignments.FirstOrDefault
 
@@ -163,7 +163,7 @@ Partial Public Class ResourceViewModel
             BaseViewModel.DisplayErrorMessage("Get Resource Repair", context2.ErrorContext, True, Nothing)
         End If
 
-        Me.ResourceRepairViewModelCollection.RaisePropertyChanged(NameOf(ResourceViewModel.RepairsVisible))
+        Me.ResourceRepairViewModelCollection.RaisePropertyChanged("RepairsVisible")
 
     End Function
 

@@ -79,7 +79,7 @@ Partial Public Class SLARequestChangeViewModel
                 Me.ActivityLK = New List(Of LKActivityViewModel)
             End If
             Me.RaisePropertyChanged("AvailableActivityLK")
-            Me.RaisePropertyChanged(NameOf(Activity_DisplayName))
+            Me.RaisePropertyChanged("Activity_DisplayName")
         End If
         ' Runs on every call, even when lookups were already loaded.
         Await Me.LoadLookupsCompletedAsync()

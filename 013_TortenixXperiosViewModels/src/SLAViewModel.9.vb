@@ -119,7 +119,7 @@ Partial Public Class SLAViewModel
             Else
                 ContactIDNavigation = Me.ContactLK.FirstOrDefault(Function(FindItem As LKContactViewModel) FindItem.ContactID = ContactIDNavigation.ContactID)
             End If
-            RaisePropertyChanged(NameOf(ContactIDNavigation))
+            RaisePropertyChanged("ContactIDNavigation")
         End If
     End Function
 
@@ -134,7 +134,7 @@ Partial Public Class SLAViewModel
             Else
                 SignedByNavigation = Me.ContactLK.FirstOrDefault(Function(FindItem As LKContactViewModel) FindItem.ContactID = SignedByNavigation.ContactID)
             End If
-            RaisePropertyChanged(NameOf(SignedByNavigation))
+            RaisePropertyChanged("SignedByNavigation")
         End If
     End Function
 

@@ -240,7 +240,7 @@ Public Class SMSPurchaseLogViewModelCollection
 
         Dim Item As SMSPurchaseLogViewModel
 
-        For Each data In ItemList
+        For Each data As SMSPurchaseLogModel In ItemList
 
             ' Entries are matched on TransID. If several share it, the first one is refreshed.
             Item = VmList.Where(Function(x)
@@ -351,7 +351,7 @@ Public Class SMSPurchaseLogViewModelCollection
 
             If ServerReply.Success Then
 
-                For Each data In ServerReply.ModelList
+                For Each data As LKUserModel In ServerReply.ModelList
                     vmData.Add(New LKUserViewModel With {.LKUserModel = data})
                 Next
 

@@ -80,7 +80,7 @@ Partial Public Class SchoolViewModel
 				PupilActivityViewModelCollection.ShowBooker = False
 				PupilActivityViewModelCollection.ShowPupil = False
 				PupilActivityViewModelCollection.ShowAcademicYearFilter = True
-				PupilActivityViewModelCollection.FilterBy = FilterByEnum.FilterByDebtor
+				PupilActivityViewModelCollection.FilterBy = PupilActivityViewModelCollection.FilterByEnum.FilterByDebtor
 				PupilActivityViewModelCollection.FilteredKey = SchoolID
 				' After the first load, later visits only rebuild the list from what is already
 				' held.

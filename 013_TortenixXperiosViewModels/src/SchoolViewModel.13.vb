@@ -16,8 +16,8 @@ Partial Public Class SchoolViewModel
         ' Param is converted with CStr and matched against member names, so each command must
         ' arrive as the exact name string.
         Select Case CStr(Param)
-            Case NameOf(OverrideTranslation), NameOf(RefreshTranslation), NameOf(RemoveProspectus),
-                    NameOf(AddProspectus), NameOf(RestoreProspectus)
+            Case "OverrideTranslation", "RefreshTranslation", "RemoveProspectus",
+                    "AddProspectus", "RestoreProspectus"
                 Return Await ProspectusItemViewModelCollection.ProcessCommandAsync(Param)
 
             Case NameOf(AddSubsidy)
@@ -26,7 +26,7 @@ Partial Public Class SchoolViewModel
                 SubsidyViewModelCollection.RefreshCollectionList(vm)
                 Return New CommandReplyContext(True)
 
-            Case NameOf(RemoveSubsidy)
+            Case "RemoveSubsidy"
                 'only delete subsidies if no tuition applicants are present against them, otherwise archive
                 Using tProxy As New TuitionApplicantProxy
                     Dim mlst = Await tProxy.GetTuitionApplicantModelListBySubsidyAsync(SubsidyViewModelCollection.CurrentListViewModel.Subsidy)

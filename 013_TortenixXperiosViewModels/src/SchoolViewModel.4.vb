@@ -75,7 +75,7 @@ Partial Public Class SchoolViewModel
             ' shared by the local authority, prospectus, school category and school type
             ' lookups. Relabelling one archive field through user code leaves the others
             ' unchanged, while a change to the "Archive" language entry changes all four.
-            If Not UserGetLabelDsc(NameOf(LocalAuthority_Archive), strResult) Then
+            If Not UserGetLabelDsc("LocalAuthority_Archive", strResult) Then
                 strResult = XperiosLanguage.GetLanguageString("Archive", "Archive")
             End If
             Return strResult
@@ -83,7 +83,7 @@ Partial Public Class SchoolViewModel
     End Property
     Public ReadOnly Property LocalAuthority_Archive_Visible As Boolean  ' Fk_Fk_LocalAuthorityLocalAuthorityFkGuid_Archive '
         Get
-            Select Case UserCodeCheckVisibility(NameOf(LocalAuthority_Archive))
+            Select Case UserCodeCheckVisibility("LocalAuthority_Archive")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -289,7 +289,7 @@ Partial Public Class SchoolViewModel
     Public ReadOnly Property Prospectus_Archive_Label As String ' Fk_Fk_ProspectusProspectusFkGuid_Archive '
         Get
             Dim strResult As String = ""
-            If Not UserGetLabelDsc(NameOf(Prospectus_Archive), strResult) Then
+            If Not UserGetLabelDsc("Prospectus_Archive", strResult) Then
                 strResult = XperiosLanguage.GetLanguageString("Archive", "Archive")
             End If
             Return strResult
@@ -297,7 +297,7 @@ Partial Public Class SchoolViewModel
     End Property
     Public ReadOnly Property Prospectus_Archive_Visible As Boolean  ' Fk_Fk_ProspectusProspectusFkGuid_Archive '
         Get
-            Select Case UserCodeCheckVisibility(NameOf(Prospectus_Archive))
+            Select Case UserCodeCheckVisibility("Prospectus_Archive")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -354,7 +354,7 @@ Partial Public Class SchoolViewModel
     Public ReadOnly Property SchoolCategory_Archive_Label As String ' Fk_Fk_SchoolCategorySchoolCategoryFkGuid_Archive '
         Get
             Dim strResult As String = ""
-            If Not UserGetLabelDsc(NameOf(SchoolCategory_Archive), strResult) Then
+            If Not UserGetLabelDsc("SchoolCategory_Archive", strResult) Then
                 strResult = XperiosLanguage.GetLanguageString("Archive", "Archive")
             End If
             Return strResult
@@ -362,7 +362,7 @@ Partial Public Class SchoolViewModel
     End Property
     Public ReadOnly Property SchoolCategory_Archive_Visible As Boolean  ' Fk_Fk_SchoolCategorySchoolCategoryFkGuid_Archive '
         Get
-            Select Case UserCodeCheckVisibility(NameOf(SchoolCategory_Archive))
+            Select Case UserCodeCheckVisibility("SchoolCategory_Archive")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -490,7 +490,7 @@ Partial Public Class SchoolViewModel
     Public ReadOnly Property SchoolType_Archive_Label As String ' Fk_Fk_SchoolTypeSchoolTypeFkGuid_Archive '
         Get
             Dim strResult As String = ""
-            If Not UserGetLabelDsc(NameOf(SchoolType_Archive), strResult) Then
+            If Not UserGetLabelDsc("SchoolType_Archive", strResult) Then
                 strResult = XperiosLanguage.GetLanguageString("Archive", "Archive")
             End If
             Return strResult
@@ -498,7 +498,7 @@ Partial Public Class SchoolViewModel
     End Property
     Public ReadOnly Property SchoolType_Archive_Visible As Boolean  ' Fk_Fk_SchoolTypeSchoolTypeFkGuid_Archive '
         Get
-            Select Case UserCodeCheckVisibility(NameOf(SchoolType_Archive))
+            Select Case UserCodeCheckVisibility("SchoolType_Archive")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show

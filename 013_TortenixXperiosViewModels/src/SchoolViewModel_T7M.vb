@@ -587,7 +587,7 @@ Partial Public Class SchoolViewModel
         End Get
     End Property
 
-    Public ReadOnly Property ActivityPlanViewModelCollection As Models.ActivityPlanViewModelCollection
+    Public ReadOnly Property ActivityPlanViewModelCollection As ActivityPlanViewModelCollection
         Get
             If GetType(IActivityServiceViewModel).IsAssignableFrom(RootViewModel?.GetType) Then
                 Return DirectCast(RootViewModel, IActivityServiceViewModel).ActivityPlanViewModelCollection
@@ -598,7 +598,7 @@ Partial Public Class SchoolViewModel
         End Get
     End Property
 
-    Public ReadOnly Property PupilActivityViewModelCollection As Models.PupilActivityViewModelCollection
+    Public ReadOnly Property PupilActivityViewModelCollection As PupilActivityViewModelCollection
         Get
             If GetType(IActivityServiceViewModel).IsAssignableFrom(RootViewModel?.GetType) Then
                 Return DirectCast(RootViewModel, IActivityServiceViewModel).PupilActivityViewModelCollection
@@ -670,7 +670,7 @@ Partial Public Class SchoolViewModel
     End Property
 
 
-    Public ReadOnly Property NonWorkingTimeViewModelCollection As Models.NonWorkingTimeViewModelCollection
+    Public ReadOnly Property NonWorkingTimeViewModelCollection As NonWorkingTimeViewModelCollection
         Get
             Return ContactViewModel.NonWorkingTimeViewModelCollection
         End Get
@@ -735,7 +735,7 @@ Partial Public Class SchoolViewModel
         Select Case PropertyName
             Case "Area",
                  "Area_AreaDsc"
-                Return If(Models.XperiosViewModel.CurrentConfiguration.UseArea,
+                Return If(XperiosViewModel.CurrentConfiguration.UseArea,
                              TortenixCoreEnums.CheckVisibilityEnum.Show,
                              TortenixCoreEnums.CheckVisibilityEnum.Hide
                              )
@@ -744,7 +744,7 @@ Partial Public Class SchoolViewModel
             ' falls back to its ViewMode rule.
             Case "LocalAuthority",
                  "LocalAuthority_LocalAuthorityDsc"
-                Return If(Models.XperiosViewModel.CurrentConfiguration.UseLocalAuthority,
+                Return If(XperiosViewModel.CurrentConfiguration.UseLocalAuthority,
                              TortenixCoreEnums.CheckVisibilityEnum.Show,
                              TortenixCoreEnums.CheckVisibilityEnum.Hide
                              )
@@ -756,7 +756,7 @@ Partial Public Class SchoolViewModel
                 ' The ward is shown only when local authorities are in use and at least one ward
                 ' is on offer. Since "Ward_WardDsc" is listed, Ward_WardDsc_Visible is decided
                 ' here alone, and its empty-value check in View mode is not reached.
-                Return If(Models.XperiosViewModel.CurrentConfiguration.UseLocalAuthority AndAlso AvailableWardLK IsNot Nothing AndAlso AvailableWardLK.Count > 0,
+                Return If(XperiosViewModel.CurrentConfiguration.UseLocalAuthority AndAlso AvailableWardLK IsNot Nothing AndAlso AvailableWardLK.Count > 0,
                              TortenixCoreEnums.CheckVisibilityEnum.Show,
                              TortenixCoreEnums.CheckVisibilityEnum.Hide
                              )
@@ -766,7 +766,7 @@ Partial Public Class SchoolViewModel
             Case "Funding",
                  "Funding_FundingDsc",
                  "Funding_FundingDsc_Visible"
-                Return If(Models.XperiosViewModel.CurrentConfiguration.UseFunding,
+                Return If(XperiosViewModel.CurrentConfiguration.UseFunding,
                              TortenixCoreEnums.CheckVisibilityEnum.Show,
                              TortenixCoreEnums.CheckVisibilityEnum.Hide
                              )

@@ -370,7 +370,7 @@ Public Class School_SelectHireSLAViewModel
 
                 Dim OldValue As Integer? = ItemModel.Quantity
 
-                If ChangePropertyValue(ItemModel.Quantity, value, "Quantity") Then
+                If ChangePropertyValue(Of Integer)(ItemModel.Quantity, value, "Quantity") Then
 
                     Me.RaisePropertyChanged("Quantity")
                     Me.RaisePropertyChanged("Quantity_Visible")

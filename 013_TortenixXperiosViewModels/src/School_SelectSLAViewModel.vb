@@ -639,7 +639,7 @@ Public Class School_SelectSLAViewModel
             If ItemModel Is Nothing = False Then
                 'Field has changed
                 Dim CurValue = ItemModel.Cost
-                Dim HasChanged = ChangePropertyValue(ItemModel.Cost, value, "Cost")
+                Dim HasChanged = ChangePropertyValue(Of Decimal)(ItemModel.Cost, value, "Cost")
                 If HasChanged = True Then
                     RaisePropertyChanged()
                     ' Cost_Formatted and Cost_Visible both derive from Cost, so they are re-raised
@@ -1026,7 +1026,7 @@ Public Class School_SelectSLAViewModel
             If ItemModel Is Nothing = False Then
                 'Field has changed
                 Dim CurValue = ItemModel.NoOfSessions
-                Dim HasChanged = ChangePropertyValue(ItemModel.NoOfSessions, value, "NoOfSessions")
+                Dim HasChanged = ChangePropertyValue(Of Integer)(ItemModel.NoOfSessions, value, "NoOfSessions")
                 If HasChanged = True Then
                     RaisePropertyChanged()
                     ' NoOfSessions_Visible is re-raised because a change to or from 0 or Nothing

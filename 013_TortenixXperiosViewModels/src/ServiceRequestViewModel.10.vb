@@ -54,7 +54,7 @@ Partial Public Class ServiceRequestViewModel
             Dim strReturn As String = ""
 
             'check to see if value is overriden in userCode
-            If UserGetLabelDsc(NameOf(ProspectusItem_Archive), strReturn) Then
+            If UserGetLabelDsc("ProspectusItem_Archive", strReturn) Then
                 Return strReturn
             Else
                 ' The language key is the bare column name without the ProspectusItem_ prefix, so
@@ -69,7 +69,7 @@ Partial Public Class ServiceRequestViewModel
     ''' </summary>
     Public ReadOnly Property ProspectusItem_Archive_Visible As Boolean
         Get
-            Select Case UserCodeCheckVisibility(NameOf([ProspectusItem_Archive]))
+            Select Case UserCodeCheckVisibility("ProspectusItem_Archive")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show

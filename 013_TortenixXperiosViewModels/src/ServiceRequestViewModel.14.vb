@@ -90,7 +90,7 @@ Partial Public Class ServiceRequestViewModel
         Get
             ' The hook is keyed by the option's own member name and not by the discount type
             ' field. Hiding the field through the hook does not hide its options.
-            Select Case Me.UserCodeCheckVisibility(NameOf(Me.ServiceType_MultiActivityDiscountType_None))
+            Select Case Me.UserCodeCheckVisibility("ServiceType_MultiActivityDiscountType_None")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -104,7 +104,7 @@ Partial Public Class ServiceRequestViewModel
 
     Public ReadOnly Property ServiceType_MultiActivityDiscountType_Percentage_Visible() As Boolean
         Get
-            Select Case Me.UserCodeCheckVisibility(NameOf(Me.ServiceType_MultiActivityDiscountType_Percentage))
+            Select Case Me.UserCodeCheckVisibility("ServiceType_MultiActivityDiscountType_Percentage")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -118,7 +118,7 @@ Partial Public Class ServiceRequestViewModel
 
     Public ReadOnly Property ServiceType_MultiActivityDiscountType_Value_Visible() As Boolean
         Get
-            Select Case Me.UserCodeCheckVisibility(NameOf(Me.ServiceType_MultiActivityDiscountType_Value))
+            Select Case Me.UserCodeCheckVisibility("ServiceType_MultiActivityDiscountType_Value")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show

@@ -782,7 +782,7 @@ Partial Public Class ServiceRequestViewModel
     ''' </summary>
     Public ReadOnly Property Status_Basket_Visible As Boolean
         Get
-            Select Case UserCodeCheckVisibility(NameOf(Status_Basket))
+            Select Case UserCodeCheckVisibility("Status_Basket")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -797,7 +797,7 @@ Partial Public Class ServiceRequestViewModel
 
     Public ReadOnly Property Status_Cancelled_Visible As Boolean
         Get
-            Select Case UserCodeCheckVisibility(NameOf(Status_Cancelled))
+            Select Case UserCodeCheckVisibility("Status_Cancelled")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -812,7 +812,7 @@ Partial Public Class ServiceRequestViewModel
 
     Public ReadOnly Property Status_DeclinedByTeacher_Visible As Boolean
         Get
-            Select Case UserCodeCheckVisibility(NameOf(Status_DeclinedByTeacher))
+            Select Case UserCodeCheckVisibility("Status_DeclinedByTeacher")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -827,7 +827,7 @@ Partial Public Class ServiceRequestViewModel
 
     Public ReadOnly Property Status_InReview_Visible As Boolean
         Get
-            Select Case UserCodeCheckVisibility(NameOf(Status_InReview))
+            Select Case UserCodeCheckVisibility("Status_InReview")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -842,7 +842,7 @@ Partial Public Class ServiceRequestViewModel
 
     Public ReadOnly Property Status_Processed_Visible As Boolean
         Get
-            Select Case UserCodeCheckVisibility(NameOf(Status_Processed))
+            Select Case UserCodeCheckVisibility("Status_Processed")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -857,7 +857,7 @@ Partial Public Class ServiceRequestViewModel
 
     Public ReadOnly Property Status_RequiresApproval_Visible As Boolean
         Get
-            Select Case UserCodeCheckVisibility(NameOf(Status_RequiresApproval))
+            Select Case UserCodeCheckVisibility("Status_RequiresApproval")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show

@@ -275,7 +275,7 @@ Partial Public Class ServiceRequestViewModel
             Dim strLabel As String = ""
             ' NameOf makes this fail to compile if ActivityRate_Archive is renamed or removed,
             ' unlike the literal keys above.
-            If Me.UserGetLabelDsc(NameOf(ActivityRate_Archive), strLabel) = False Then
+            If Me.UserGetLabelDsc("ActivityRate_Archive", strLabel) = False Then
                 strLabel = XperiosLanguage.GetLanguageString("Archive", "Archive")
             End If
 
@@ -284,7 +284,7 @@ Partial Public Class ServiceRequestViewModel
     End Property
     Public ReadOnly Property ActivityRate_Archive_Visible As Boolean
         Get
-            Select Case Me.UserCodeCheckVisibility(NameOf(ActivityRate_Archive))
+            Select Case Me.UserCodeCheckVisibility("ActivityRate_Archive")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified

@@ -30,7 +30,7 @@ Partial Public Class ServiceRequestViewModelCollection
                 ' When ClearList is True, OrElse skips the identity check, so every entry in the
                 ' reply is loaded, including IDs that repeat within it. When appending, each entry
                 ' scans the whole list.
-                If (ClearList) OrElse (Me.VmList.Any(Function(Entry) Entry.ServiceRequestIdentity = poModel.ID) = False) Then
+                If (ClearList) OrElse (Me.VmList.Any(Function(Entry) Entry.ID = poModel.ID) = False) Then
                     ' The new view model is not assigned here; only Me is handed to it. Each
                     ' initialisation is awaited before the next starts, so entries load one at a
                     ' time in reply order.
@@ -65,7 +65,7 @@ Partial Public Class ServiceRequestViewModelCollection
 
             ' Retain a list of view models 
             For Each poModel As LKServiceRequestModel In poReply.ModelList
-                If (ClearList) OrElse (Me.VmList.Any(Function(Entry) Entry.ServiceRequestIdentity = poModel.ID) = False) Then
+                If (ClearList) OrElse (Me.VmList.Any(Function(Entry) Entry.ID = poModel.ID) = False) Then
                     Await New ServiceRequestViewModel(Me,
                                                    True,
                                                    Nothing,
@@ -97,7 +97,7 @@ Partial Public Class ServiceRequestViewModelCollection
 
             ' Retain a list of view models 
             For Each poModel As LKServiceRequestModel In poReply.ModelList
-                If (ClearList) OrElse (Me.VmList.Any(Function(Entry) Entry.ServiceRequestIdentity = poModel.ID) = False) Then
+                If (ClearList) OrElse (Me.VmList.Any(Function(Entry) Entry.ID = poModel.ID) = False) Then
                     Await New ServiceRequestViewModel(Me,
                                                    True,
                                                    Nothing,
@@ -128,7 +128,7 @@ Partial Public Class ServiceRequestViewModelCollection
 
             ' Retain a list of view models
             For Each poModel As LKServiceRequestModel In poReply.ModelList
-                If (ClearList) OrElse (Me.VmList.Any(Function(Entry) Entry.ServiceRequestIdentity = poModel.ID) = False) Then
+                If (ClearList) OrElse (Me.VmList.Any(Function(Entry) Entry.ID = poModel.ID) = False) Then
                     Await New ServiceRequestViewModel(Me,
                                                    True,
                                                    Nothing,

@@ -4,7 +4,7 @@ Partial Public Class ServiceRequestViewModelCollection
         Dim VM As ServiceRequestViewModel
         For Each Value In ItemList
             ' Only the first view model with a matching Id is updated.
-            VM = VmList.Where(Function(p) p.Id = Value.Id).FirstOrDefault
+            VM = VmList.Where(Function(p) p.ID = Value.ServiceRequest).FirstOrDefault
             If VM Is Nothing Then
                 VM = New ServiceRequestViewModel(Me, True, Value, Nothing, False)
             Else

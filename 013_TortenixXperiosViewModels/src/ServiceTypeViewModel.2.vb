@@ -331,7 +331,7 @@ Partial Public Class ServiceTypeViewModel
             If value.HasValue = False Then Exit Property
 
             Dim oldVal As Integer? = ItemModel.BookingType
-            If ChangePropertyValue(ItemModel.BookingType, value, "BookingType") Then
+            If ChangePropertyValue(Of Integer)(ItemModel.BookingType, value, "BookingType") Then
                 Me.RaisePropertyChanged("BookingType")
                 ' BookingType_Formatted is derived from BookingType, so its bindings are refreshed
                 ' along with the raw value.

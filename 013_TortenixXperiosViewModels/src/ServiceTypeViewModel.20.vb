@@ -228,7 +228,7 @@ Partial Public Class ServiceTypeViewModel
                             Exit Function
                         End If
                         'update the lookup value in the list and set selected,  triggers binding refresh
-                        LKListItem = LKServiceTypeViewModelCollection.VMLK.Where(Function(obs) obs.ServiceType = ServiceType).FirstOrDefault
+                        LKListItem = LKServiceTypeViewModelCollection.VMLK.Where(Function(obs) obs.ID = ServiceType).FirstOrDefault
                         ' Only the first entry with a matching key is updated. If there is no
                         ' match, the list is left unchanged.
                         If LKListItem IsNot Nothing Then
@@ -246,7 +246,7 @@ Partial Public Class ServiceTypeViewModel
                 If LKServiceTypeViewModelCollection IsNot Nothing Then
                     ' The deleted key must be present in VMLK, because the match is used below
                     ' without a check.
-                    LKListItem = LKServiceTypeViewModelCollection.VMLK.Where(Function(obs) obs.ServiceType = ServiceType).FirstOrDefault
+                    LKListItem = LKServiceTypeViewModelCollection.VMLK.Where(Function(obs) obs.ID = ServiceType).FirstOrDefault
 
                     Dim NewLKViewModel = LKListItem.LKServiceTypeModel
 

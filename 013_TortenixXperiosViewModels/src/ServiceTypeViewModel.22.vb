@@ -54,7 +54,7 @@ Partial Public Class ServiceTypeViewModel
             Me.RaisePropertyChanged("AvailableAreaLK")
             ' Raised after the list is assigned so the shown selection text is read again once
             ' the list is in place.
-            Me.RaisePropertyChanged(NameOf(Area_DisplayName))
+            Me.RaisePropertyChanged("Area_DisplayName")
 
             ' Lookups run one after another; a failed reply for one list does not stop the
             ' later ones.
@@ -70,7 +70,7 @@ Partial Public Class ServiceTypeViewModel
             End If
             'Force Update the GUI
             Me.RaisePropertyChanged("AvailableDepartmentLK")
-            Me.RaisePropertyChanged(NameOf(Department_DisplayName))
+            Me.RaisePropertyChanged("Department_DisplayName")
 
             Dim LedgerCodeReply As ServerLKModelListReplyContext(Of LKLedgerCodeModel) = Await New LedgerCodeProxy(Me.UseMaster, False).LedgerCodeLookupAsync("").ConfigureAwait(False)
             Dim CompletedTempLedgerCodeLK As New List(Of LKLedgerCodeViewModel)
@@ -84,7 +84,7 @@ Partial Public Class ServiceTypeViewModel
             End If
             'Force Update the GUI
             Me.RaisePropertyChanged("AvailableLedgerCodeLK")
-            Me.RaisePropertyChanged(NameOf(LedgerCode_DisplayName))
+            Me.RaisePropertyChanged("LedgerCode_DisplayName")
 
             Dim NoteOfInterestAreaReply As ServerLKModelListReplyContext(Of LKNoteOfInterestAreaModel) = Await New NoteOfInterestAreaProxy(Me.UseMaster, False).NoteOfInterestAreaLookupAsync("").ConfigureAwait(False)
             Dim CompletedTempNoteOfInterestAreaLK As New List(Of LKNoteOfInterestAreaViewModel)
@@ -98,7 +98,7 @@ Partial Public Class ServiceTypeViewModel
             End If
             'Force Update the GUI
             Me.RaisePropertyChanged("AvailableNoteOfInterestAreaLK")
-            Me.RaisePropertyChanged(NameOf(NoteOfInterestArea_DisplayName))
+            Me.RaisePropertyChanged("NoteOfInterestArea_DisplayName")
 
             Dim ServiceTypeReply As ServerLKModelListReplyContext(Of LKServiceTypeModel) = Await New ServiceTypeProxy(Me.UseMaster, False).ServiceTypeLookupAsync("").ConfigureAwait(False)
             Dim CompletedTempServiceTypeLK As New List(Of LKServiceTypeViewModel)
@@ -113,7 +113,7 @@ Partial Public Class ServiceTypeViewModel
             'Force Update the GUI
             Me.RaisePropertyChanged("AvailableServiceTypeLK")
             ' The service type list drives the resource service type selection text.
-            Me.RaisePropertyChanged(NameOf(ResourceServiceType_DisplayName))
+            Me.RaisePropertyChanged("ResourceServiceType_DisplayName")
 
             Dim TeacherActivityTypeReply As ServerLKModelListReplyContext(Of LKTeacherActivityTypeModel) = Await New TeacherActivityTypeProxy(Me.UseMaster, False).TeacherActivityTypeLookupAsync("").ConfigureAwait(False)
             Dim CompletedTempTeacherActivityTypeLK As New List(Of LKTeacherActivityTypeViewModel)
@@ -127,7 +127,7 @@ Partial Public Class ServiceTypeViewModel
             End If
             'Force Update the GUI
             Me.RaisePropertyChanged("AvailableTeacherActivityTypeLK")
-            Me.RaisePropertyChanged(NameOf(TeacherActivityType_DisplayName))
+            Me.RaisePropertyChanged("TeacherActivityType_DisplayName")
 
             Dim UserReply As ServerLKModelListReplyContext(Of LKUserModel) = Await New UserProxy(Me.UseMaster, False).UserLookupAsync("").ConfigureAwait(False)
             Dim CompletedTempUserLK As New List(Of LKUserViewModel)
@@ -143,8 +143,8 @@ Partial Public Class ServiceTypeViewModel
             Me.RaisePropertyChanged("AvailableUserLK")
             ' Manager and assistant manager are both chosen from the same user list, so both
             ' refresh together.
-            Me.RaisePropertyChanged(NameOf(Manager_DisplayName))
-            Me.RaisePropertyChanged(NameOf(AssistantManager_DisplayName))
+            Me.RaisePropertyChanged("Manager_DisplayName")
+            Me.RaisePropertyChanged("AssistantManager_DisplayName")
         End If
 
         ' This runs on every call, including calls where the lists were already loaded.

@@ -107,7 +107,7 @@ Public Class SessionViewModelCollection
         Return serverReply  ' EXIT POINT
       End If
 
-      Dim itemToAdd As New SessionViewModel(Me, True, , New LKSessionViewModel With {.LKSessionModel = lookupReply.Model})
+      Dim itemToAdd As New SessionViewModel(Me, True, Nothing, New LKSessionViewModel With {.LKSessionModel = lookupReply.Model})
       Await itemToAdd.InitialiseDataloadAsync()
 
       serverReply.ReplyObject = itemToAdd
@@ -136,7 +136,7 @@ Public Class SessionViewModelCollection
       End If
 
       For Each model As LKSessionModel In lookupListReply.ModelList
-        Dim itemToAdd As New SessionViewModel(Me, True, , New LKSessionViewModel With {.LKSessionModel = model})
+        Dim itemToAdd As New SessionViewModel(Me, True, Nothing, New LKSessionViewModel With {.LKSessionModel = model})
         Await itemToAdd.InitialiseDataloadAsync()
       Next
 

@@ -288,6 +288,11 @@ Partial Public Class StudyMemberViewModel
         End Get
     End Property
 
+    ' What the study member screen is opened for: entering a study member.
+    Public Enum UseAsEnum
+        StudyMemberEntry
+    End Enum
+
     Private m_UseAs As UseAsEnum
     Public Property UseAs As UseAsEnum
         Get

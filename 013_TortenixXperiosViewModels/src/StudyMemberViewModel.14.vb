@@ -75,7 +75,7 @@ Partial Public Class StudyMemberViewModel
 	End Function
 
 
-	Public Async Function GetItemAsync(studyMemberId As Integer, dependantsMask As Integer) As Task(Of ServerReplyContext)
+	Public Overloads Async Function GetItemAsync(studyMemberId As Integer, dependantsMask As Integer) As Task(Of ServerReplyContext)
 		Me.IncludeDependantsMask = dependantsMask
 		' Returns without reloading when no update is required.
 		If Not Await UpdateRequiredAsync() Then

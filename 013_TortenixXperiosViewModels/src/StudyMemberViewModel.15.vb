@@ -19,7 +19,7 @@ Partial Public Class StudyMemberViewModel
 #Region "Create,Update,Delete"
 
 
-    Protected Overrides Async Function UpdateAsync() As Task(Of ServerReplyContext)
+    Protected Async Function UpdateAsync() As Task(Of ServerReplyContext)
 
         ' A reply whose Success is false stops the update before anything is sent to the proxy.
         Dim result = Await BeforeUpdateUserCodeAsync()
@@ -60,7 +60,7 @@ Partial Public Class StudyMemberViewModel
 
     End Sub
 
-    Protected Overrides Sub InitLookupObservers()
+    Protected Sub InitLookupObservers()
         MyBase.InitLookupObservers()
 
         AddHandler PupilLKModel.NotifyTo, AddressOf EnsurePupilID_PupilLKLoadedAsync
@@ -82,7 +82,7 @@ Partial Public Class StudyMemberViewModel
 
     End Sub
 
-    Protected Overrides Sub InitSelectorObservers()
+    Protected Sub InitSelectorObservers()
         MyBase.InitSelectorObservers()
 
         AddHandler StudyItemLKModel.LoadFromModelAsync, AddressOf LoadStudyItemIDsAsync
@@ -90,7 +90,7 @@ Partial Public Class StudyMemberViewModel
 
     End Sub
 
-    Protected Overrides Async Function LoadLookupDataBoundAsync() As Task(Of Boolean)
+    Protected Async Function LoadLookupDataBoundAsync() As Task(Of Boolean)
 
         Await LoadLookupsAsync()
 

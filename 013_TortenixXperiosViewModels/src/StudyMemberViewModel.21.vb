@@ -28,7 +28,7 @@ Public Partial Class StudyMemberViewModel
 
 #Region " Validation "
 
-    Protected Overrides Function MyValidate(errorList As List(Of String), checkOtherObjects As Boolean) As Boolean
+    Protected Function MyValidate(errorList As List(Of String), checkOtherObjects As Boolean) As Boolean
 
         Return MyBase.MyValidate(errorList, checkOtherObjects)
     End Function

@@ -4,7 +4,7 @@ Imports Tortenix.Core
 Imports Tortenix.Core.ViewModels
 
 Partial Public Class StudyMemberViewModel
-    Implements Tortenix.Core.ViewModels.ITaskPanelViewModel
+    Implements ITaskPanelViewModel
 
 #Region "UserCodeCheckVisibility"
     Public ReadOnly Property Study_Visible As Boolean

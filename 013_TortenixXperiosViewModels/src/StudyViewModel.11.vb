@@ -101,7 +101,7 @@ Partial Public Class StudyViewModel
                     Await LoadListLookupsAsync(VMStudyListLookupEnum.LeaveReason)
                     Await LoadListLookupsAsync(VMStudyListLookupEnum.DiscountCode)
                     Me.StudyMemberViewModelCollection.RaisePropertyChanged("AvailableAcademicYearLK")
-                    Me.StudyMemberViewModelCollection.FilterBy = ViewModels.XperiosCollectionViewModelBase.FilterByEnum.FilterByStudy
+                    Me.StudyMemberViewModelCollection.FilterBy = PupilActivityViewModelCollection.FilterByEnum.FilterByStudy
                     Me.StudyMemberViewModelCollection.FilteredKey = Me.Study
                     ' This is Nothing when the current academic year is not in the available list.
                     Me.StudyMemberViewModelCollection.FilteredAcademicYear = Me.AvailableAcademicYearLK.Where(Function(x) x.AcademicYearNo = CurrentAcademicYearNo).FirstOrDefault

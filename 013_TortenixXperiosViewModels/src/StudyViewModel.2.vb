@@ -337,7 +337,7 @@ Partial Public Class StudyViewModel
         Get
             ' As with the academic year list, this is Nothing until the base list is assigned.
             If LedgerCodeLK IsNot Nothing Then
-                Return FilterLookup(Of LKLedgerCodeViewModel)(NameOf(LedgerCode), LedgerCodeLK)
+                Return FilterLookup(Of LKLedgerCodeViewModel)("LedgerCode", LedgerCodeLK)
             End If
             Return Nothing
         End Get
@@ -367,7 +367,7 @@ Partial Public Class StudyViewModel
     Public ReadOnly Property AvailableDiscountCodeLK() As List(Of LKDiscountCodeViewModel)
         Get
             If DiscountCodeLK IsNot Nothing Then
-                Return FilterLookup(Of LKDiscountCodeViewModel)(NameOf(DiscountCode), DiscountCodeLK)
+                Return FilterLookup(Of LKDiscountCodeViewModel)("DiscountCode", DiscountCodeLK)
             End If
             Return Nothing
         End Get
@@ -387,7 +387,7 @@ Partial Public Class StudyViewModel
     Public ReadOnly Property AvailableEthnicGroupLK() As List(Of LKEthnicGroupViewModel)
         Get
             If EthnicGroupLK IsNot Nothing Then
-                Return FilterLookup(Of LKEthnicGroupViewModel)(NameOf(EthnicGroup), EthnicGroupLK)
+                Return FilterLookup(Of LKEthnicGroupViewModel)("EthnicGroup", EthnicGroupLK)
             End If
             Return Nothing
         End Get

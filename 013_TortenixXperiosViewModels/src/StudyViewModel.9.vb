@@ -17,7 +17,7 @@ Partial Public Class StudyViewModel
         If ServerReplyContext.Success Then
             Dim StudyProxy As StudyProxy
 
-            StudyProxy = New StudyProxy(UseMaster, Offline:=False)
+            StudyProxy = New StudyProxy(UseMaster, False)
             ' Α. Βασικο ενημερωμενου 
             If ItemModel.IsAddedOrModifiedOrDeleted Then
 
@@ -59,7 +59,7 @@ Partial Public Class StudyViewModel
                         Dim StudyItemViewModel As StudyItemViewModel
                         Dim StudyItemStudyProxy As StudyItemProxy
 
-                        StudyItemStudyProxy = New StudyItemProxy(UseMaster, Offline:=False)
+                        StudyItemStudyProxy = New StudyItemProxy(UseMaster, False)
                         ' Items with no model are skipped. Each remaining item refreshes its own
                         ' lookup data.
                         For Each StudyItemViewModel In StudyItemViewModelCollection.VmFilteredList
@@ -124,14 +124,14 @@ Partial Public Class StudyViewModel
 
             ' The local sync copy is written before the lookup row is fetched, so it is updated
             ' even if the fetch fails.
-            Await StudyProxy.UpdateStudyToSyncAsync(IsSync:=True, StudyModel)
+            Await StudyProxy.UpdateStudyToSyncAsync(RecordInSync:=True, StudyModel)
 
             If LKStudyViewModelCollection IsNot Nothing Then
                 Dim ServerLKStudyModelContext As ServerLKModelReplyContext(Of LKStudyModel)
 
                 ' The lookup row comes from the server by the Study key. If the call fails or
                 ' returns no model, the local list is left as it is.
-                ServerLKStudyModelContext = Await StudyProxy.StudyLookupItemAsync(Item:=Me.Study)
+                ServerLKStudyModelContext = Await StudyProxy.StudyLookupItemAsync(Study:=Me.Study)
                 If ServerLKStudyModelContext.Success Then
                     Dim LKStudyModel As LKStudyModel
 
@@ -164,7 +164,7 @@ Partial Public Class StudyViewModel
                                 If LKStudyViewModelCollection.VMLK IsNot Nothing Then
                                     Dim LKStudyViewModel As LKStudyViewModel
 
-                                    LKStudyViewModel = LKStudyViewModelCollection.VMLK.Where(Function(Item) Item.Study = Me.Study).FirstOrDefault
+                                    LKStudyViewModel = LKStudyViewModelCollection.VMLK.Where(Function(Item) Item.ID = Me.Study).FirstOrDefault
                                     If LKStudyViewModel IsNot Nothing Then
 
                                         LKStudyViewModel.LKStudyModel = LKStudyModel
@@ -179,7 +179,7 @@ Partial Public Class StudyViewModel
             If LKStudyViewModelCollection IsNot Nothing Then
                 Dim LKStudyViewModel As LKStudyViewModel = Nothing
 
-                LKStudyViewModel = LKStudyViewModelCollection.VMLK.Where(Function(Item) Item.Study = Me.Study).FirstOrDefault
+                LKStudyViewModel = LKStudyViewModelCollection.VMLK.Where(Function(Item) Item.ID = Me.Study).FirstOrDefault
 
                 Dim LKStudyModel As LKStudyModel
 
@@ -196,7 +196,7 @@ Partial Public Class StudyViewModel
             End If
 
             ' The sync copy is deleted even when no lookup collection is given.
-            Await StudyProxy.DeleteStudyToSyncAsync(IsSync:=True, Study:=Me.Study)
+            Await StudyProxy.DeleteStudyToSyncAsync(RecordInSync:=True, Study:=Me.Study)
         End If
     End Function
 
@@ -226,9 +226,9 @@ Partial Public Class StudyViewModel
                                            .Tags = Me.Tags}
 
             StudyModel.Archive = Me.Archive
-            Await StudyProxy.UpdateStudyToSyncAsync(IsSync:=True, StudyModel)
+            Await StudyProxy.UpdateStudyToSyncAsync(RecordInSync:=True, StudyModel)
         ElseIf ItemModel.WasDeleted Then
-            Await StudyProxy.DeleteStudyToSyncAsync(IsSync:=True, Me.Study)
+            Await StudyProxy.DeleteStudyToSyncAsync(RecordInSync:=True, Me.Study)
         End If
     End Function
 End Class

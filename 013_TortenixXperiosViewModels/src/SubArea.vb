@@ -35,7 +35,7 @@ Public Class SubArea
     End Property
 
     <Browsable(False)>
-    Public ReadOnly Property VisibleHeight(EvaluatorAssembly As Object, DataItem As DataRow) As Short
+    Default Public ReadOnly Property VisibleHeight(EvaluatorAssembly As Object, DataItem As DataRow) As Short
         Get
 
             ' A hidden sub-area contributes 0 to the area's visible height. Its design Height

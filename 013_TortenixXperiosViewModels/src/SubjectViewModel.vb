@@ -956,7 +956,7 @@ Partial Public Class SubjectViewModel
 
             Dim ReturnString As String = ""
 
-            If UserGetLabelDsc(NameOf(ResourceGroup_Archive), ReturnString) = False Then
+            If UserGetLabelDsc("ResourceGroup_Archive", ReturnString) = False Then
                 Return XperiosLanguage.GetLanguageString("Archive", "Archive")
             End If
 
@@ -967,7 +967,7 @@ Partial Public Class SubjectViewModel
     Public ReadOnly Property ResourceGroup_Archive_Visible As Boolean
         Get
 
-            Select Case UserCodeCheckVisibility(NameOf(ResourceGroup_Archive))
+            Select Case UserCodeCheckVisibility("ResourceGroup_Archive")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
 
                     Return False
@@ -1163,7 +1163,7 @@ Partial Public Class SubjectViewModel
     Public Overrides Sub BeforeGetItem()
         Call MyBase.BeforeGetItem()
 
-        IncludeDependantsMask = CommandEnums.GetItemIncludeDependantsEnum.SubjectLanguage
+        IncludeDependantsMask = SubjectDependantEnum.SubjectLanguageModel
     End Sub
     Public Overrides Sub ViewModeChanged()
         MyBase.ViewModeChanged()
@@ -1556,7 +1556,7 @@ Partial Public Class SubjectViewModel
 
         Using LanguageProxy As New LanguageProxy
 
-            Dim ReplyContext As ServerModelListReplyContext(Of LanguageModel) = Await LanguageProxy.GetLanguageModelListAsync(False, 0, Tortenix.Xperios.Core.Culture.ZendevioSupportedLanguageList.Count)
+            Dim ReplyContext As ServerModelListReplyContext(Of LanguageModel) = Await LanguageProxy.GetLanguageModelListAsync(False, 0, Zendevio.Models.Culture.ZendevioSupportedLanguageList.Count)
 
             If ReplyContext.Success = False Then
                 Return ReplyContext.ToServerReplyContext
@@ -1763,7 +1763,7 @@ Partial Public Class SubjectViewModel
 
         ' This is a bitwise test of the mask. The language rows load only when the SubjectLanguage
         ' bit is set.
-        If IncludeDependantsMask And CommandEnums.GetItemIncludeDependantsEnum.SubjectLanguage Then
+        If IncludeDependantsMask And SubjectDependantEnum.SubjectLanguageModel Then
             Await Me.SubjectLanguageViewModelCollection.LoadDependantListAsync(Me.ItemModel.SubjectLanguageModels)
             Me.SubjectLanguageViewModelCollection.RefreshCollectionList(DataEnums.SetCurrentRecordEnum.Current)
         End If

@@ -690,12 +690,12 @@ Public Class TableViewModel
     Public Overrides Function DefineMenuToolBar() As List(Of ToolBarItem)
         MyBase.DefineMenuToolBar()
 
-        ToolBarItems.Add(New ToolBarItem With {.ToolBarItemKey = "Sep1", .ToolBarItemType = ToolBarItem.ToolBarItemTypeEnum.Seperator})
+        ToolBarItems.Add(New ToolBarItem With {.ToolBarItemKey = "Sep1", .ToolBarItemType = ToolBarItem.ToolBarItemTypeEnum.Separator})
         ToolBarItems.Add(New ToolBarItem With {.ToolBarItemKey = "AddColumn", .ToolBarToolTip = XperiosLanguage.GetLanguageString("AddColumn_ToolTip", "Add Column"), .ButtonPath = "ItemAdd",
                      .ToolBarItemVisibleAction = Function() ShowToolBarTool("AddColumn")})
         ToolBarItems.Add(New ToolBarItem With {.ToolBarItemKey = "RemoveColumn", .ToolBarToolTip = XperiosLanguage.GetLanguageString("RemoveColumn_ToolTip", "Remove Column"), .ButtonPath = "ItemDelete",
                      .ToolBarItemVisibleAction = Function() ShowToolBarTool("RemoveColumn")})
-        ToolBarItems.Add(New ToolBarItem With {.ToolBarItemKey = "Sep2", .ToolBarItemType = ToolBarItem.ToolBarItemTypeEnum.Seperator})
+        ToolBarItems.Add(New ToolBarItem With {.ToolBarItemKey = "Sep2", .ToolBarItemType = ToolBarItem.ToolBarItemTypeEnum.Separator})
         ToolBarItems.Add(New ToolBarItem With {.ToolBarItemKey = "AddColumnEnum", .ToolBarToolTip = XperiosLanguage.GetLanguageString("AddColumnEnum_ToolTip", "Add Column Enum"), .ButtonPath = "AddRecord",
                      .ToolBarItemVisibleAction = Function() ShowToolBarTool("AddColumnEnum")})
         ToolBarItems.Add(New ToolBarItem With {.ToolBarItemKey = "RemoveColumnEnum", .ToolBarToolTip = XperiosLanguage.GetLanguageString("RemoveColumnEnum_ToolTip", "Remove Column Enum"), .ButtonPath = "DeleteRecord",

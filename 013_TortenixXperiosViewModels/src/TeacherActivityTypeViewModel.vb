@@ -633,7 +633,7 @@ Public Class TeacherActivityTypeViewModel
           End If
         Else
           If LKTeacherActivityTypeViewModelCollection IsNot Nothing AndAlso LKTeacherActivityTypeViewModelCollection.VMLK IsNot Nothing Then
-            Dim FoundVMLK As LKTeacherActivityTypeViewModel = (From VMLK In LKTeacherActivityTypeViewModelCollection.VMLK Where VMLK.TeacherActivityType = Me.TeacherActivityType).FirstOrDefault
+            Dim FoundVMLK As LKTeacherActivityTypeViewModel = (From VMLK In LKTeacherActivityTypeViewModelCollection.VMLK Where VMLK.ID = Me.TeacherActivityType).FirstOrDefault
 
             If FoundVMLK IsNot Nothing Then
               FoundVMLK.LKTeacherActivityTypeModel = LKActSrv
@@ -649,7 +649,7 @@ Public Class TeacherActivityTypeViewModel
       Dim OldVMLK As LKTeacherActivityTypeViewModel = Nothing
 
       If LKTeacherActivityTypeViewModelCollection IsNot Nothing Then
-        OldVMLK = (From VMLK In LKTeacherActivityTypeViewModelCollection.VMLK Where VMLK.TeacherActivityType = Me.TeacherActivityType).FirstOrDefault
+        OldVMLK = (From VMLK In LKTeacherActivityTypeViewModelCollection.VMLK Where VMLK.ID = Me.TeacherActivityType).FirstOrDefault
         Dim OldLK As LKTeacherActivityTypeModel = OldVMLK.LKTeacherActivityTypeModel
         LKTeacherActivityTypeViewModelCollection.VMLK.Remove(OldVMLK)
         If (From VMLK In LKTeacherActivityTypeViewModelCollection.VMFilteredLK).Count = 0 Then

@@ -287,9 +287,9 @@ Public Overrides Function GetFilteredList() As IEnumerable(Of TeacherContractFTE
             Next
 
             'Check to see if this viewmodel requires updating (any childviewmodels might have modified this).
-            If (From x In (VmList.Where(Function(x) x.IsUpdateRequired(ObjectStateAction)))).Count > 0 Then
+            If (From x In (VmList.Where(Function(x) (x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.IsUpdateRequired(ObjectStateAction))))).Count > 0 Then
                 'Call the before update event code
-                For Each Item In VmList.Where(Function(x) x.IsUpdateRequired(ObjectStateAction))
+                For Each Item In VmList.Where(Function(x) (x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.IsUpdateRequired(ObjectStateAction)))
                     Dim Reply = Await Item.BeforeUpdateUserCodeAsync
 
                     If Reply.Success = False Then
@@ -299,7 +299,7 @@ Public Overrides Function GetFilteredList() As IEnumerable(Of TeacherContractFTE
                     End If
                 Next
 
-                Dim TeacherContractFTEList As List(Of TeacherContractFTEModel) = (From TeacherContractFTEViewModel In VmList.Where(Function(x) x.IsUpdateRequired(ObjectStateAction))
+                Dim TeacherContractFTEList As List(Of TeacherContractFTEModel) = (From TeacherContractFTEViewModel In VmList.Where(Function(x) (x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.IsUpdateRequired(ObjectStateAction)))
                                                                                   Select TeacherContractFTEViewModel.ItemModel).ToList
 
                 'Update any changed parent records.
@@ -319,7 +319,7 @@ Public Overrides Function GetFilteredList() As IEnumerable(Of TeacherContractFTE
                 'Update any NM lookup tables
                 'Create the lookup items records which need creating.
 
-                For Each Item In (From x In VmList.Where(Function(x) x.IsUpdateRequired(ObjectStateAction))
+                For Each Item In (From x In VmList.Where(Function(x) (x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.IsUpdateRequired(ObjectStateAction)))
                                   Where x.ItemModelBase.WasAddedOrModified)
                     ' Re-reads the lookup after the main save so that a lookup-backed item shows
                     ' the values now held on the server.
@@ -339,7 +339,7 @@ Public Overrides Function GetFilteredList() As IEnumerable(Of TeacherContractFTE
                 ' Only items whose lookup view model has ModifyProperties set feed the sync table.
                 ' Added or modified items are copied into fresh models with just these four
                 ' fields, and deleted items contribute only their ID.
-                For Each TeacherContractFTE As TeacherContractFTEViewModel In (From x In VmList.Where(Function(x) x.IsUpdateRequired(ObjectStateAction))
+                For Each TeacherContractFTE As TeacherContractFTEViewModel In (From x In VmList.Where(Function(x) (x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.IsUpdateRequired(ObjectStateAction)))
                                                                                Where x.LKTeacherContractFTEViewModel IsNot Nothing AndAlso x.LKTeacherContractFTEViewModel.ModifyProperties)
 
                     If TeacherContractFTE.ItemModelBase.IsAddedOrModified Then
@@ -383,7 +383,7 @@ Public Overrides Function GetFilteredList() As IEnumerable(Of TeacherContractFTE
 
             'Call the after update event code
             If AllReply.Success Then
-                For Each Item In VmList.Where(Function(x) x.IsUpdateRequired(ObjectStateAction))
+                For Each Item In VmList.Where(Function(x) (x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.IsUpdateRequired(ObjectStateAction)))
                     Dim Reply = Await Item.AfterUpdateUserCodeAsync
 
                     If Reply.Success = False Then
@@ -417,7 +417,7 @@ Public Overrides Function GetFilteredList() As IEnumerable(Of TeacherContractFTE
 
             'Reset the ObjectState back from Modified/Deleted once saved
             'Remove any deleted records.
-            For Each item In (From x In VmList.Where(Function(x) x.IsUpdateRequired(ObjectStateAction)).ToList)
+            For Each item In (From x In VmList.Where(Function(x) (x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.IsUpdateRequired(ObjectStateAction))).ToList)
                 item.ItemModel.AcceptAllChanges()
                 If item.ItemModel.ObjectState = ObjectStateEnum.Deleted Then
                     Me.VmList.Remove(item)

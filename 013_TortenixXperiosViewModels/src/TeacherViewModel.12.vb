@@ -293,7 +293,7 @@ Partial Public Class TeacherViewModel
                             Dim MyLKTeacherViewModel As LKTeacherViewModel
 
                             ' Get the viewmodel that matches this item
-                            MyLKTeacherViewModel = LKTeacherViewModelCollection.VMLK.Where(Function(x) x.TeacherID = TeacherID).FirstOrDefault
+                            MyLKTeacherViewModel = LKTeacherViewModelCollection.VMLK.Where(Function(x) x.ID = TeacherID).FirstOrDefault
 
                             ' Check for not found (probably filtered)
                             If MyLKTeacherViewModel IsNot Nothing Then
@@ -323,7 +323,7 @@ Partial Public Class TeacherViewModel
                 If LKTeacherViewModelCollection IsNot Nothing Then
 
                     ' Find it in the list
-                    MyLKTeacherViewModel = LKTeacherViewModelCollection.VMLK.Where(Function(x) x.TeacherID = TeacherID).FirstOrDefault
+                    MyLKTeacherViewModel = LKTeacherViewModelCollection.VMLK.Where(Function(x) x.ID = TeacherID).FirstOrDefault
 
                     ' Check for a valid view model
                     If MyLKTeacherViewModel IsNot Nothing Then

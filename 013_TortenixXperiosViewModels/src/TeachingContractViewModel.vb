@@ -1000,7 +1000,7 @@ Partial Public Class TeachingContractViewModel
             With MR
                 If .Success Then
                     LKViewModel = New LKTeachingContractViewModel With {
-                            .LKTeachingContractModel = .Model
+                            .LKTeachingContractModel = MR.Model
                         }
                     Await LoadLookupsAsync()
                 End If

@@ -203,7 +203,7 @@ Partial Public Class TuitionApplicantViewModel
     End If
 
     If Me.IsInActivity Then
-      Dim results1 = Await Me.LoadPupilDiaryAsync()
+      Dim results1 = Await Me.EnsurePupilDiaryIsLoaded()
 
       If Not results1.Success Then
         Return results1

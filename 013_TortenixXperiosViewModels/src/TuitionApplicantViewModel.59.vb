@@ -26,14 +26,13 @@ Partial Public Class TuitionApplicantViewModel
         End If
     End Function
 
-    Public Overrides Async Function EnsureRemissionEvidenceLoadedAsync() As Task(Of ServerReplyContext)
+    Public Async Function EnsureRemissionEvidenceLoadedAsync() As Task(Of ServerReplyContext)
 
         Dim retSRC As New ServerReplyContext
 
         If RemissionEvidenceViewModelCollection Is Nothing Then
             ' Details not loaded
-            RemissionEvidenceViewModelCollection = New RemissionEvidenceViewModelCollection
-            RemissionEvidenceViewModelCollection.InitialiseViewModel()
+            RemissionEvidenceViewModelCollection = New RemissionEvidenceViewModelCollection(RootViewModel, Me, True)
             Dim pSRC As ServerModelListReplyContext(Of RemissionEvidenceModel) = Await RemissionEvidenceViewModelCollection.GetItemsByTuitionApplicantAsync(TuitionApplicant)
             retSRC = pSRC
             If retSRC.Success Then

@@ -156,5 +156,34 @@ Partial Public Class TuitionApplicantViewModel
         Return consentReply
     End Function
 
+    ''' <summary>
+    ''' Set once the pupil's diary is loaded (EnsurePupilDiaryIsLoaded, LoadActivityPlanDiaryAsync).
+    ''' </summary>
+    Public Property IsPupilDiaryLoaded As Boolean
+        Get
+            Return m_IsPupilDiaryLoaded
+        End Get
+        Set
+            If ChangePropertyValue(m_IsPupilDiaryLoaded, value, String.Empty) Then
+                RaisePropertyChanged(NameOf(IsPupilDiaryLoaded))
+            End If
+        End Set
+    End Property
+    Private m_IsPupilDiaryLoaded As Boolean
+
+    ''' <summary>
+    ''' Set once the teacher's diary for the activity plan year is loaded (EnsureTeacherDiaryIsLoaded).
+    ''' </summary>
+    Public Property IsTeacherDiaryLoaded As Boolean
+        Get
+            Return m_IsTeacherDiaryLoaded
+        End Get
+        Set
+            If ChangePropertyValue(m_IsTeacherDiaryLoaded, value, String.Empty) Then
+                RaisePropertyChanged(NameOf(IsTeacherDiaryLoaded))
+            End If
+        End Set
+    End Property
+    Private m_IsTeacherDiaryLoaded As Boolean
 
 End Class

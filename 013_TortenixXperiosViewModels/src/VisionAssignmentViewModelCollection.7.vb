@@ -33,7 +33,7 @@ Partial Public Class VisionAssignmentViewModelCollection
 
             ' Entries are matched by Guid; a match keeps its existing view model and only gets
             ' the new model.
-            Dim ItemVm As VisionAssignmentViewModel = VmList.Where(Function(x) x.ItemGuid = itemModelItem.Guid).FirstOrDefault
+            Dim ItemVm As VisionAssignmentViewModel = VmList.Where(Function(x) x.VisionAssignment = itemModelItem.VisionAssignment).FirstOrDefault
             If IsNothing(ItemVm) Then
                 ItemVm = New VisionAssignmentViewModel(Me, True, itemModelItem, Nothing, False)
             Else

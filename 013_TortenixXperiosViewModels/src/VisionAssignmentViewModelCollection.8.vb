@@ -17,12 +17,12 @@ Partial Public Class VisionAssignmentViewModelCollection
             If Not l_ServerReply.Success Then Return l_ServerReply
         Next
 
-        For Each nitm In (From x In VmList Where x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.WasAddedOrModifiedOrDeleted(ObjectStateAction))
+        For Each nitm In (From x In VmList Where x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.IsUpdateRequired(ObjectStateAction))
             l_ServerReply = Await nitm.BeforeUpdateUserCodeAsync
             If Not l_ServerReply.Success Then Return l_ServerReply
         Next
 
-        Dim l_VisionAssignments = (From x In VmList Where x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.WasAddedOrModifiedOrDeleted(ObjectStateAction) Select x.ItemModel).ToList
+        Dim l_VisionAssignments = (From x In VmList Where x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.IsUpdateRequired(ObjectStateAction) Select x.ItemModel).ToList
         ' With no changed items, the save, lookup refresh, sync, after-update code and progress
         ' step are all skipped.
         If l_VisionAssignments.Count > 0 Then
@@ -44,7 +44,7 @@ Partial Public Class VisionAssignmentViewModelCollection
 
             ' Only items whose lookup view model has ModifyProperties set are synced to the shared
             ' store. Other items are saved but not synced.
-            For Each vm In (From x In VmList Where x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.WasAddedOrModifiedOrDeleted(ObjectStateAction))
+            For Each vm In (From x In VmList Where x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.IsUpdateRequired(ObjectStateAction))
                 If vm.LKVisionAssignmentViewModel IsNot Nothing AndAlso vm.LKVisionAssignmentViewModel.ModifyProperties Then
                     ' Added or modified items are sent as new field copies. Deleted items are sent
                     ' only by their VisionAssignment key.
@@ -108,7 +108,7 @@ Partial Public Class VisionAssignmentViewModelCollection
 
         ' The list is copied first because deleted items are removed from VmList inside this loop.
         ' An item is removed only if it is still Deleted after AcceptAllChanges.
-        For Each itm In (From x In VmList Where x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.WasAddedOrModifiedOrDeleted(ObjectStateAction)).ToList
+        For Each itm In (From x In VmList Where x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.IsUpdateRequired(ObjectStateAction)).ToList
             itm.ItemModel.AcceptAllChanges()
             If itm.ItemModel.ObjectState = DataEnums.ObjectStateEnum.Deleted Then
                 VmList.Remove(itm)

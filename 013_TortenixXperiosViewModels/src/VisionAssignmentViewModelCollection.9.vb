@@ -55,9 +55,9 @@ Partial Public Class VisionAssignmentViewModelCollection
 
         ' These display names are raised after the teacher list is in place, so any reread sees
         ' the new entries.
-        Me.RaisePropertyChanged(NameOf(TeacherID_DisplayName))
-        Me.RaisePropertyChanged(NameOf(Moderator_DisplayName))
-        Me.RaisePropertyChanged(NameOf(Partner_DisplayName))
+        Me.RaisePropertyChanged("TeacherID_DisplayName")
+        Me.RaisePropertyChanged("Moderator_DisplayName")
+        Me.RaisePropertyChanged("Partner_DisplayName")
 
 #End Region 'Notify VMC Link Properties changed
 
@@ -84,7 +84,7 @@ Partial Public Class VisionAssignmentViewModelCollection
 
 #Region "Notify VMC Link Properties changed"
 
-        Me.RaisePropertyChanged(NameOf(VisionPeriod_DisplayName))
+        Me.RaisePropertyChanged("VisionPeriod_DisplayName")
 
 #End Region 'Notify VMC Link Properties changed
 
@@ -111,7 +111,7 @@ Partial Public Class VisionAssignmentViewModelCollection
 
 #Region "Notify VMC Link Properties changed"
 
-        Me.RaisePropertyChanged(NameOf(VisionWorkflow_DisplayName))
+        Me.RaisePropertyChanged("VisionWorkflow_DisplayName")
 
 #End Region 'Notify VMC Link Properties changed
 

@@ -78,7 +78,7 @@ Public Class ContactActivity_SelectSMSToSendViewModelCollection
 
     End Function
 
-    Public Async Function GetItemsAsync(ContactActivity As Guid) As Task(Of Tortenix.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.ContactActivity_SelectSMSToSendModel))
+    Public Async Function GetItemsAsync(ContactActivity As Guid) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.ContactActivity_SelectSMSToSendModel))
 
         ' The reply is returned even when Success is False, so the caller can inspect it. Only a
         ' successful reply replaces the list.

@@ -7,7 +7,7 @@ Imports SkiaSharp
 
 Partial Public Class ActivityPlanViewModelCollection
     Inherits ListBaseViewModelCollection(Of ActivityPlanViewModel)
-    Implements IHelpPopup, PAS.IActivityClientViewModel, IExcelViewModel
+    Implements IHelpPopup, IActivityClientViewModel, IExcelViewModel
 
     Private Async Function LoadWaitingListLookupAsync() As Task(Of ServerReplyContext)
         ' Once the waiting list has loaded, later calls skip all lookup and server work and report

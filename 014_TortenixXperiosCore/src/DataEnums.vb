@@ -81,12 +81,26 @@ Public Class DataEnums
         Removed = Deleted
         ' The sign-in's spelling of Unchanged.
         NoChange = Unchanged
+        ' The non-working-time screens' spellings: a loaded row, one to insert or update, and an
+        ' inactivated row dropped from the list after AcceptAllChanges.
+        AllPropertiesLoaded = Unchanged
+        MarkedAsNew = Added
+        MarkedAsModified = Modified
+        Inactive = Deleted
         ' Further callers' spellings: a record not yet saved; rows dropped after AcceptAllChanges;
         ' a deleted row restored to its unchanged state.
         [New] = Added
         DeleteRequired = Deleted
         Archived = Deleted
         Original = Unchanged
+        ' The teacher screens' spellings: children marked to go, change or be added when the teacher
+        ' is saved; DeleteSuccessful is a deleted row after AcceptAllChanges.
+        PendingDelete = Deleted
+        DeleteOnSave = Deleted
+        DeleteSuccessful = Deleted
+        DeletedAndAccepted = Deleted
+        UpdateOnSave = Modified
+        InsertOnSave = Added
         ' The view models' further spellings: a row to insert, to update (a session waiting to be
         ' ended is a changed row), to delete, or clean again.
         Add = Added
@@ -503,6 +517,9 @@ Public Class DataEnums
         ' The library items name the customer's two accounts after the product.
         TortenixCustomer = CustomerPrivateAccount
         TortenixCustomerPublic = CustomerPublicAccount
+        ' The contact activities' attachments are stored in the customer's private account.
+        DB = CustomerPrivateAccount
+        UmdTransient = CustomerPrivateAccount
     End Enum
 
     Public Enum BlobCreateOptionEnum
@@ -512,6 +529,7 @@ Public Class DataEnums
         ' A save that replaces the blob creates the customer's container, private, where it is missing.
         Overwrite = CreateAsPrivate
         ReplaceIfExists = CreateAsPrivate
+        CreateOverwriteAlways = CreateAsPrivate
         ReplaceAlways = CreateAsPrivate
         ' A new issue attachment, saved under a fresh name in the customer's private container.
         FailIfExists = CreateAsPrivate

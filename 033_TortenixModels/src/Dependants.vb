@@ -17,11 +17,15 @@ End Enum
 Public Enum ApplicationDependantEnum
 	None
 	ApplicationLineModel
+	' The spelling some view models use.
+	ApplicationLines = ApplicationLineModel
 End Enum
 
 Public Enum ApplicationLineDependantEnum
 	None
 	ApplicationLineContactConsentModel
+	' The spelling some view models use.
+	ApplicationLineContactConsents = ApplicationLineContactConsentModel
 End Enum
 
 ''' <summary>
@@ -43,16 +47,22 @@ End Enum
 Public Enum AuditionApplicantDependantEnum
 	None
 	AuditionApplicantItemModel
+	' The spelling some view models use.
+	AuditionApplicantItems = AuditionApplicantItemModel
 End Enum
 
 Public Enum AuditionApplicantItemDependantEnum
 	None
 	AuditionApplicantItemTimeSlotModel
+	' The spelling some view models use.
+	AuditionApplicantItemTimeSlot = AuditionApplicantItemTimeSlotModel
 End Enum
 
 Public Enum AuditionItemDependantEnum
 	None
 	AuditionItemTimeSlotModel
+	' The spelling some view models use.
+	AuditionItemTimeSlots = AuditionItemTimeSlotModel
 End Enum
 
 Public Enum ActivityRateDependantEnum
@@ -144,6 +154,8 @@ End Enum
 Public Enum VisionAssignmentDependantEnum
 	None
 	VisionAssignmentItemModel
+	' The spelling some view models use.
+	VisionAssignmentItems = VisionAssignmentItemModel
 End Enum
 
 Public Enum QnADocumentDependantEnum
@@ -154,6 +166,8 @@ End Enum
 Public Enum QnADocumentAnswerDependantEnum
 	None
 	QnADocumentQuestionModel
+	' The spelling some view models use.
+	QnADocumentQuestionModels = QnADocumentQuestionModel
 End Enum
 
 Public Enum ResourceGroupDependantEnum

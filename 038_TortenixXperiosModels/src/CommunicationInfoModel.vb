@@ -58,6 +58,8 @@ Public Class CommunicationInfoModel
         PupilAbsentWarning1 = 200000
         PupilAbsentWarning2 = 200001
         PupilAbsentWarning3 = 200002
+        ' The communications screen's spelling of the user invitation.
+        CreateUser = UserInvite
     End Enum
 
     ''' <summary>

@@ -319,6 +319,9 @@ Public Class ConfigurationModel
   Public Enum AllocatePaymentsOptionEnum
     <System.ComponentModel.Description("Combine Invoices onto single Payment Schedule")> SharedPaymentSchedules = 1
     <System.ComponentModel.Description("Payment Schedule Per Invoice")> IndividualPaymentSchedules = 2
+    ' The configuration screen's spellings.
+    CombineInvoicesOntoSinglePaymentSchedule = SharedPaymentSchedules
+    PaymentScheduleperInvoice = IndividualPaymentSchedules
   End Enum
 
   ''' <summary>

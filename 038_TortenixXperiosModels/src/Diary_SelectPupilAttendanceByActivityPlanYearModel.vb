@@ -45,6 +45,10 @@ Public Class Diary_SelectPupilAttendanceByActivityPlanYearModel
 	<DataMember()> _
 	Public Property SessionNo As Integer = 0
 
+	' TuitionApplicant (the pupil's tuition place the attendance belongs to)
+	<DataMember()> _
+	Public Property TuitionApplicant As Guid = Guid.Empty
+
 #End Region
 
 #Region "Network additions"

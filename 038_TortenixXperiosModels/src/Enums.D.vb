@@ -21,6 +21,9 @@ Public Enum ContactActivityDependantEnum
     None = 0 'No Dependancies
     ContactActivityItemModel = 1 'Dependant Table
     ContactActivityAttachmentModel = 2 'Dependant Table
+    ' The contact activity list's spellings.
+    ContactActivityItem = ContactActivityItemModel
+    ContactActivityAttachment = ContactActivityAttachmentModel
 End Enum
 
 ''' <summary>

@@ -19,6 +19,8 @@ Public Class LedgerCodeModel
     Public Enum LedgerCodeTypeEnum
         <System.ComponentModel.Description("Asset")> Asset = 10
         <System.ComponentModel.Description("Income")> Income = 60
+        ' The resource screen's name for the ledger codes of resources, which are assets.
+        Resource = Asset
 
     End Enum
 

@@ -138,6 +138,8 @@ Public Class ProspectusItemModel
     Daily = 1
     <Description("Termly")>
     Termly = 2
+    ' A frequency the prospectus item screen tests for beside Daily; no item of this program is given it.
+    Hourly = 3
   End Enum
 #End Region
 

@@ -33,6 +33,7 @@ Public Class TeachingContractModel
         <Description("Claims")> Claims = 0
         <Description("Salaried")> Salaried = 1
         <Description("Sub Contract")> SubContract = 2
+        Pay_Claim = Claims
     End Enum
 
     Public Class ContractSigningFrequencyEnum

@@ -22,6 +22,10 @@ Public Class XperiosEnums
 		' The activity plan screens' names: a contact owns a teacher's schedule; the other owners they
 		' test for are given no schedule by this program, each has a number of its own.
 		Contact = Teacher
+		' A school's class schedule is the school's, a parent's is the debtor's, a venue is a centre.
+		SchoolClass = School
+		Parent = Debtor
+		Venue = Centre
 		Undefined = 100
 		Room = 101
 		Other = 102
@@ -49,6 +53,12 @@ Public Class XperiosEnums
 		Refund = DebtorLedgerRefund
 		Adjustment = DebtorLedgerJournal
 		DirectInvoiceFromActivityCost = 111
+		' The refund approval task's spelling of an invoice.
+		TRANSTYPE_INVOICE = DebtorLedgerInvoice
+		' The contact ledger's spellings: an invoice, a receipt and an adjustment (a ledger journal).
+		TransInvoice = DebtorLedgerInvoice
+		ledgTrans_Receipt = DebtorLedgerReceipt
+		ledgTrans_Adjust = DebtorLedgerJournal
 	End Enum
 
 	''' <summary>
@@ -152,6 +162,12 @@ Public Class XperiosEnums
 		Prospect = ContactCategoryProspect
 		ParentGuardian = 256
 		Pupil = ContactCategoryPupil
+		' The diary's own owner categories (DiaryViewModel): a group's session, a pupil's place in a
+		' group session, and the teacher entries under a pupil's or a contact's session.
+		Group = 65536
+		PupilGroup = 131072
+		PupilTeacher = 262144
+		ContactTeacher = 524288
 		XperiosTeacher = 1024
 		XperiosUser = ContactCategoryXperiosUser
 		Repairer = ContactCategoryRepairer

@@ -80,6 +80,30 @@ Public Class ConfigurationProxy
         Return results
     End Function
 
+    ' The configuration is one record on the server, not a table of the local cache: its lookup
+    ' is that record.
+    Public Async Function ConfigurationLookupAsync(Optional Predicate As String = "") As Task(Of ServerLKModelListReplyContext(Of LKConfigurationModel))
+        Dim oResult As New ServerLKModelListReplyContext(Of LKConfigurationModel)
+        Dim Reply = Await GetModelAsync(Of LKConfigurationModel)("Configuration", "").ConfigureAwait(False)
+        If Reply.Success Then
+            oResult.ModelList = New List(Of LKConfigurationModel) From {Reply.Model}
+        Else
+            oResult.SetError(Reply.ErrorContext, "")
+        End If
+        Return oResult
+    End Function
+
+    Public Async Function ConfigurationLookupItemAsync(Configuration As Guid) As Task(Of ServerLKModelReplyContext(Of LKConfigurationModel))
+        Dim oResult As New ServerLKModelReplyContext(Of LKConfigurationModel)
+        Dim aryRec = Await ConfigurationLookupAsync()
+        If aryRec.Success Then
+            oResult.Model = aryRec.ModelList.FirstOrDefault(Function(m) m.Configuration = Configuration)
+        Else
+            oResult.SetError(aryRec.ErrorContext, "")
+        End If
+        Return oResult
+    End Function
+
     Public Async Function UpdateConfigurationModelAsync(ConfigurationModel As ConfigurationModel) As Task(Of ServerReplyContext)
         Dim results = Await UpdateModelAsync(Of ConfigurationModel)("Configuration", ConfigurationModel).ConfigureAwait(False)
         If results.Success Then

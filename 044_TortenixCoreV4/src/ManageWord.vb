@@ -110,6 +110,26 @@ Public Class ManageWord
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Merges a letter held as a stream (a stored document of a menu item): it is saved to a file
+    ''' in the temp folder, with TemplateLocation's extension, and merged from there.
+    ''' </summary>
+    Public Sub MergeLetter(Template As Stream)
+        If Template Is Nothing Then
+            MergeLetter()
+            Return
+        End If
+        Dim Extension = Path.GetExtension(TemplateLocation)
+        If String.IsNullOrEmpty(Extension) Then Extension = ".doc"
+        Dim FileName = Path.Combine(Path.GetTempPath(), String.Format("TortenixLetter_{0}{1}", Guid.NewGuid().ToString("N"), Extension))
+        If Template.CanSeek Then Template.Position = 0
+        Using File As New FileStream(FileName, FileMode.Create, FileAccess.Write)
+            Template.CopyTo(File)
+        End Using
+        TemplateLocation = FileName
+        MergeLetter()
+    End Sub
+
     Private Sub AttachDataSource(Doc As Object)
         Doc.MailMerge.MainDocumentType = wdFormLetters
         Doc.MailMerge.OpenDataSource(m_DataSourceFileName)

@@ -143,6 +143,7 @@ Public Enum TortenixProductID
 	[MyOpportunity] = TortenixEnsembleEnterprise
 	[OE] = TortenixEnsembleEnterprise
 	[Quorum] = TortenixQuorum
+	[Rapt] = TortenixAquiant
 	[SSP] = TortenixAquiant
 	[Schools] = TortenixEnsembleEnterprise
 	[TortenixEmployee] = TortenixEnsembleEnterprise

@@ -70,6 +70,62 @@ Partial Public Class SchoolProxy
     End Function
 
     ''' <summary>
+    ''' Returns the non-deleted schools whose DFENumber equals the argument, from the working or
+    ''' master table; the spreadsheet imports find a school by it.
+    ''' </summary>
+    Public Async Function SchoolLookupByDFENumberAsync(DFENumber As String, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerModelListReplyContext(Of LKSchoolModel))
+        Dim ServerReplyContext As New ServerModelListReplyContext(Of LKSchoolModel)
+        ' If the table check fails, the method returns before any SQL is built, and the caller
+        ' gets the validation error unchanged.
+        Dim ValidationTest As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
+        If (ValidationTest.Success = False) Then
+            ServerReplyContext.Success = False
+            ServerReplyContext.ErrorContext = ValidationTest.ErrorContext
+            Return ServerReplyContext
+        End If
+        Dim TableName As String = "tblSchool"
+
+        ' With the master flag set, the query targets tblSchoolMaster instead of tblSchool.
+        If UseMasterDatabase = True Then
+            TableName = TableName & "Master"
+        End If
+
+        Dim SqlCommand As String = ""
+        Dim SortOrder As String = GetLookupListSortOrder()
+
+        If SortOrder = "" Then
+            SortOrder = "order by DFENumber"
+        End If
+        SqlCommand = LookupSQL(UseMasterDatabase)
+        SqlCommand = SqlCommand & " where (DFENumber = @DFENumber) and " & TableName & ".RecordDeleted=0 " & SortOrder
+        Dim RetrieveCommand As SqliteCommand = New SqliteCommand(SqlCommand, LocalDatabase.LocalDatabaseConnection)
+        RetrieveCommand.Parameters.AddWithValue("@DFENumber", If(DFENumber, String.Empty))
+        Try
+            RetrieveCommand.CommandType = System.Data.CommandType.Text
+            ' The reader is disposed here, before the command is disposed in Finally.
+            Using DataReader As SqliteDataReader = Await RetrieveCommand.ExecuteReaderAsync()
+                While DataReader.Read()
+                    ServerReplyContext.ModelList.Add(ReadLookup(DataReader))
+                End While
+            End Using
+            ' When no rows match, an empty ModelList is returned. That case is not treated as an
+            ' error.
+            Return ServerReplyContext
+        Catch Ex As Exception
+            ' Failures are reported through the reply context rather than thrown, so callers must
+            ' check Success.
+            ServerReplyContext.Success = False
+            ServerReplyContext.ErrorContext = Tortenix.DataProxy.ProxyHelper.GetErrorContext(Ex, MethodBase.GetCurrentMethod.ToString)
+            ServerReplyContext.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(RetrieveCommand)
+            Return ServerReplyContext
+        Finally
+            If RetrieveCommand IsNot Nothing Then
+                RetrieveCommand.Dispose()
+            End If
+        End Try
+    End Function
+
+    ''' <summary>
     ''' Returns the non-deleted schools linked to the given ZendevioContactID, from the working or
     ''' master table.
     ''' </summary>

@@ -116,6 +116,51 @@ Partial Public Class TeacherProxy
         Return ReplyContext
     End Function
 
+    ''' <summary>
+    ''' Finds live teacher rows whose PayReference equals the given text exactly; the spreadsheet
+    ''' imports find a teacher by it.
+    ''' </summary>
+    Public Async Function TeacherLookupByPayReferenceAsync(PayReference As String, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerModelListReplyContext(Of LKTeacherModel))
+        Dim ReplyContext As New ServerModelListReplyContext(Of LKTeacherModel)
+        Dim ValidationReplyContext As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)
+        If Not ValidationReplyContext.Success Then
+            ReplyContext.Success = False
+            ReplyContext.ErrorContext = ValidationReplyContext.ErrorContext
+            Return ReplyContext
+        End If
+
+        Dim tn As String = "tblTeacher"
+        If UseMasterDatabase Then
+            tn = tn & "Master"
+        End If
+
+        Dim SQ As String = ""
+
+        Dim SortOrder As String = GetLookupListSortOrder()
+        If SortOrder = "" Then
+            SortOrder = "order by DateStarted"
+        End If
+
+        SQ = LookupSQL(UseMasterDatabase)
+        SQ &= " where (PayReference = @PayReference) and " & tn & ".RecordDeleted=0 " & SortOrder
+        Using clsCommand As New SqliteCommand(SQ, LocalDatabase.LocalDatabaseConnection)
+            Try
+                clsCommand.CommandType = CommandType.Text
+                clsCommand.Parameters.AddWithValue("@PayReference", If(PayReference, String.Empty))
+                Using dbd As SqliteDataReader = Await clsCommand.ExecuteReaderAsync()
+                    While dbd.Read
+                        ReplyContext.ModelList.Add(ReadLookup(dbd))
+                    End While
+                End Using
+            Catch ex As Exception
+                ReplyContext.Success = False
+                ReplyContext.ErrorContext = GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod().ToString)
+                ReplyContext.ErrorContext.AdditionalInformation = DocumentSQLiteCommand(clsCommand)
+            End Try
+        End Using
+        Return ReplyContext
+    End Function
+
     Public Async Function TeacherLookupByZendevioContactIDAsync(ZendevioContactID As Guid, Optional UseMasterDatabase As Boolean = False) As Task(Of ServerModelListReplyContext(Of LKTeacherModel))
         Dim ReplyContext As New ServerModelListReplyContext(Of LKTeacherModel)
         Dim ValidationReplyContext As ServerObjectReplyContext(Of Boolean) = ValidateLocalTable(UseMasterDatabase)

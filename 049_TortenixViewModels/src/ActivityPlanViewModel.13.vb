@@ -86,15 +86,15 @@ Partial Public Class ActivityPlanViewModel
     End Function
 
 
-    Public Overrides Function GetAvailableLK(Of ListType As LKBaseViewModel)() As IEnumerable(Of ListType)
+    Public Overrides Function GetAvailableLK(Of ListType As ILKBaseViewModel)() As IEnumerable(Of ListType)
         ' Only the service type list is offered here, and only for plan type "L"; any other
         ' case returns Nothing rather than an empty list.
         If GetType(ListType) Is GetType(LKServiceTypeViewModel) AndAlso ServiceTypeLK IsNot Nothing Then
             Select Case ActivityPlanType
                 Case "L"
                     ' The type check above makes ListType the service type view model, so this
-                    ' cast holds.
-                    Return CType(ServiceTypeLK.Where(Function(x) x.ServiceTypeCategory <> noActivitiesBudget), IEnumerable(Of ListType))
+                    ' cast holds. Service types with no category (0) are left out.
+                    Return CType(ServiceTypeLK.Where(Function(x) x.ServiceTypeCategory <> 0), IEnumerable(Of ListType))
             End Select
         End If
         Return Nothing

@@ -29,14 +29,14 @@ Partial Public Class ActivityPlanViewModel
 
   ''' <summary>
   ''' Attached items share the parent's filtered list. A detached item filters its own TeacherLK
-  ''' through isForeignKeyAvailable on every read, so TeacherLK must be set before this is read.
+  ''' to its teachers that are not archived on every read, so TeacherLK must be set before this is read.
   ''' </summary>
   Public ReadOnly Property AvailableTeacherLK() As List(Of LKTeacherViewModel)
     Get
       If ParentCollection IsNot Nothing Then
         Return ParentCollection.AvailableTeacherLK
       Else
-        Return (From x In TeacherLK Where isForeignKeyAvailable(x)).ToList()
+        Return (From x In TeacherLK Where Not x.Archive).ToList()
       End If
     End Get
   End Property

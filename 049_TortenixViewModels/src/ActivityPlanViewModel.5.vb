@@ -561,7 +561,7 @@ Partial Public Class ActivityPlanViewModel
                 ' reads this getter, so one redraw of the screen can queue several fetches for the
                 ' same key.
                 If m_Debtor_DebtorLK Is Nothing OrElse (m_Debtor_DebtorLK.ID <> Debtor) Then
-                    Dim query As TortenixDataProxy = Me.GetDataProxy()
+                    Dim query As New DebtorProxy
                     ' The lookup is fetched on a thread-pool task that is not awaited, so this
                     ' getter returns the cached value at once. That is Nothing on the first read,
                     ' or the previous debtor's row until the task finishes. The new row is only
@@ -572,10 +572,10 @@ Partial Public Class ActivityPlanViewModel
                         ' Debtor is read when the task runs, not when it was queued, so a key
                         ' changed in between is the one fetched. The data proxy is taken on the
                         ' calling thread before the task starts.
-                        Dim RowData As LKDebtorModel = Await Task.Run(Function() query.Fetch(Of LKDebtorModel)("cmpLKDebtor", Debtor))
+                        Dim RowData = Await query.DebtorLookupItemAsync(Debtor.Value, False)
                         ' Whichever fetch finishes last sets the field, and nothing checks that
-                        ' RowData still belongs to the current Debtor.
-                        m_Debtor_DebtorLK = New LKDebtorViewModel(RowData)
+                        ' RowData still belongs to the current Debtor. A failed fetch leaves it.
+                        If RowData.Success Then m_Debtor_DebtorLK = New LKDebtorViewModel With {.LKDebtorModel = RowData.Model}
                     End Function)
                 End If
             End If

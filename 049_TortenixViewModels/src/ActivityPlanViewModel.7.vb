@@ -57,8 +57,8 @@ Partial Public Class ActivityPlanViewModel
                    'Need to run this async 
                    'because the parent will call its ChildChanged and attempt to update its CHildCollections
                    'which will use LINQ to find the child and this will cause the "already being enumerated error"
-                   VenueID_ContactLK = Await App.GetViewModelAsync(Of LKContactViewModel)(VenueID)
-                   Return
+                   Dim reply = Await New Tortenix.DataProxy.ContactProxy().ContactLookupItemAsync(VenueID.Value, False)
+                   If reply.Success Then VenueID_ContactLK = New LKContactViewModel With {.LKContactModel = reply.Model}
                  End Function)
 
       End If

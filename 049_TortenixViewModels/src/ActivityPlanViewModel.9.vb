@@ -17,14 +17,14 @@ Partial Public Class ActivityPlanViewModel
 	Public Overloads Property PupilID_PupilLK As LKPupilViewModel
 		Get
 			' The cached pupil is reused only while its ID matches PupilID. A missing or
-			' mismatched cache starts a load on a pool thread. The match ignores SchoolYear, so
-			' changing the year alone keeps the old lookup.
+			' mismatched cache starts a load on a pool thread.
 			If Me.PupilID.HasValue AndAlso (m_PupilID_PupilLK Is Nothing OrElse (m_PupilID_PupilLK Is Nothing OrElse m_PupilID_PupilLK.ID <> Me.PupilID)) Then
 				Task.Run(Async Function()
 							 ' The loaded pupil goes straight into the backing field and bypasses
 							 ' the setter, so a background load never marks the record or its
 							 ' parent collection modified.
-							 Me.m_PupilID_PupilLK = Await LKPupilProxy.Instance.LoadSingle(Me.PupilID, Me.SchoolYear)
+							 Dim reply = Await New PupilProxy().PupilLookupItemAsync(Me.PupilID.Value, False)
+							 If reply.Success Then Me.m_PupilID_PupilLK = New LKPupilViewModel With {.LKPupilModel = reply.Model}
 						 End Function)
 			End If
 			' Returns without waiting for the load. Right after PupilID changes, this is Nothing

@@ -301,9 +301,9 @@ Partial Public Class ApplicationLineViewModel
       ' Every read made while that is still true starts another Task.Run.
       If VenueContactID.HasValue = True AndAlso (m_VenueContactID_ContactLK Is Nothing OrElse m_VenueContactID_ContactLK.ID <> VenueContactID) Then
         Task.Run(Async Function()
-                   ' The fetched object is only assigned to the local x, so the return below
-                   ' does not depend on this task finishing.
-                   dim x = Await GetLKObject(Of LKContactViewModel)(VenueContactID)
+                   ' The fetched contact fills the cache; the return below does not wait for it.
+                   Dim reply = Await New Tortenix.DataProxy.ContactProxy().ContactLookupItemAsync(VenueContactID.Value, False)
+                   If reply.Success Then m_VenueContactID_ContactLK = New LKContactViewModel With {.LKContactModel = reply.Model}
                  End Function)
       End If
 

@@ -514,7 +514,8 @@ Partial Public Class ApplicationLineViewModel
                 ' RunAsync only holds the task and is not awaited here, so an exception from
                 ' the load does not reach the caller of this getter.
                 Dim RunAsync = Task.Run(Async Function() As Task
-                                            m_Contact2ID_ContactLK = Await ModelData.ContactManager.GetLKContactAsync(Contact2ID)
+                                            Dim reply = Await New Tortenix.DataProxy.ContactProxy().ContactLookupItemAsync(Contact2ID.Value, False)
+                                            If reply.Success Then m_Contact2ID_ContactLK = New LKContactViewModel With {.LKContactModel = reply.Model}
                                         End Function)
 
             End If

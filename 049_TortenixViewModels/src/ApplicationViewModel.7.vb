@@ -219,10 +219,8 @@ Partial Public Class ApplicationViewModel
                 ' fetch, and each completed task overwrites the cache in turn.
                 Task.Run(
                     Async Function()
-                        m_CardTransaction_CardTransactionLK = Await RecordManager.ViewModelGetAsync(Of LKCardTransactionViewModel)(CardTransaction)
-                        ' The fetched record is bound to this record's database before anything
-                        ' reads it through the cache.
-                        m_CardTransaction_CardTransactionLK.SetHomeDB(DBName)
+                        Dim reply = Await New Tortenix.DataProxy.CardTransactionProxy().CardTransactionLookupItemAsync(CardTransaction.Value, False)
+                        If reply.Success Then m_CardTransaction_CardTransactionLK = New LKCardTransactionViewModel With {.LKCardTransactionModel = reply.Model}
                     End Function
                     )
             End If

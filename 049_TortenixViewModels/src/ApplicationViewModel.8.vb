@@ -297,10 +297,11 @@ Partial Public Class ApplicationViewModel
             ' so the next read does not load again. With no CardSchedule, nothing loads and
             ' the field is returned as it stands.
             If CardSchedule IsNot Nothing AndAlso (m_CardSchedule_CardScheduleLK Is Nothing OrElse m_CardSchedule_CardScheduleLK.ID <> CardSchedule) Then
-                ' The bind helper gets read and write access to the private field through
-                ' these two lambdas, so it fills the cache itself instead of returning a
-                ' value.
-                BindLKCardScheduleViewModel((Function() m_CardSchedule_CardScheduleLK), (Sub(l) m_CardSchedule_CardScheduleLK = l), CardSchedule)
+                ' The schedule is fetched in the background and fills the cache when it arrives.
+                Task.Run(Async Function()
+                             Dim reply = Await New Tortenix.DataProxy.CardScheduleProxy().CardScheduleLookupItemAsync(CardSchedule.Value, False)
+                             If reply.Success Then m_CardSchedule_CardScheduleLK = New LKCardScheduleViewModel With {.LKCardScheduleModel = reply.Model}
+                         End Function)
             End If
 
             Return m_CardSchedule_CardScheduleLK
@@ -1069,7 +1070,10 @@ Partial Public Class ApplicationViewModel
             ' The invoice loads on demand in the same way as the schedule. It loads only when
             ' InvoiceTransID has a value and the cache is empty or holds another ID.
             If InvoiceTransID IsNot Nothing AndAlso (m_InvoiceTransID_DLInvoiceLK Is Nothing OrElse m_InvoiceTransID_DLInvoiceLK.ID <> InvoiceTransID) Then
-                BindLKDLInvoiceViewModel((Function() m_InvoiceTransID_DLInvoiceLK), (Sub(l) m_InvoiceTransID_DLInvoiceLK = l), InvoiceTransID)
+                Task.Run(Async Function()
+                             Dim reply = Await New Tortenix.DataProxy.DLInvoiceProxy().DLInvoiceLookupItemAsync(InvoiceTransID.Value, False)
+                             If reply.Success Then m_InvoiceTransID_DLInvoiceLK = New LKDLInvoiceViewModel With {.LKDLInvoiceModel = reply.Model}
+                         End Function)
             End If
 
             Return m_InvoiceTransID_DLInvoiceLK

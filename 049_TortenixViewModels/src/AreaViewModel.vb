@@ -363,7 +363,7 @@ Public Class AreaViewModel
                         ' The shared lookup list is updated only when the console's current
                         ' collection holds areas; otherwise vmLK stays Nothing and only the server
                         ' sync runs.
-                        If TypeOf ConsoleViewModel.CollectionDisplayContainerViewModel.LKViewModelCollection Is LKAreaViewModelCollection Then vmLK = CType(ConsoleViewModel.CollectionDisplayContainerViewModel.LKViewModelCollection, LKAreaViewModelCollection)
+                        If TypeOf EnsembleViewModel.ConsoleViewModel.CollectionDisplayContainerViewModel.LKViewModelCollection Is LKAreaViewModelCollection Then vmLK = CType(EnsembleViewModel.ConsoleViewModel.CollectionDisplayContainerViewModel.LKViewModelCollection, LKAreaViewModelCollection)
 
 
                         result = Await AfterUpdateUserCode()

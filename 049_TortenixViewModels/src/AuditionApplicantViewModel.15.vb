@@ -113,7 +113,7 @@ Partial Public Class AuditionApplicantViewModel
             ItemModel.Experience = ResultContext.ReplyObject
             RaisePropertyChanged(NameOf(ItemModel.Experience))
             RaisePropertyChanged("Experience_Visible")
-            PropertyModified(NameOf(ItemModel.Experience))
+            PropertyModified(NameOf(ItemModel.Experience), "", False)
         Else
             DisplayErrorMessage("Get AuditionApplicant Experience", ResultContext.ErrorContext)
         End If
@@ -135,7 +135,7 @@ Partial Public Class AuditionApplicantViewModel
             ItemModel.Reason = ResultContext.ReplyObject
             RaisePropertyChanged(NameOf(ItemModel.Reason))
             RaisePropertyChanged("Reason_Visible")
-            PropertyModified(NameOf(ItemModel.Reason))
+            PropertyModified(NameOf(ItemModel.Reason), "", False)
         Else
             DisplayErrorMessage("Get AuditionApplicant Reason", ResultContext.ErrorContext)
         End If
@@ -156,7 +156,7 @@ Partial Public Class AuditionApplicantViewModel
             RaisePropertyChanged("AdditionalInformationXML_Visible")
             ' The formatted view is built from the XML, so it is refreshed as well.
             RaisePropertyChanged("AdditionalInformationXML_Formatted")
-            PropertyModified(NameOf(ItemModel.AdditionalInformationXML))
+            PropertyModified(NameOf(ItemModel.AdditionalInformationXML), "", False)
         Else
             DisplayErrorMessage("Get AuditionApplicant AdditionalInformationXML", ResultContext.ErrorContext)
         End If
@@ -177,7 +177,7 @@ Partial Public Class AuditionApplicantViewModel
             RaisePropertyChanged("AuditionResultXML_Visible")
             ' The formatted result is built from the XML, so it is refreshed as well.
             RaisePropertyChanged("AuditionResultXML_Formatted")
-            PropertyModified(NameOf(ItemModel.AuditionResultXML))
+            PropertyModified(NameOf(ItemModel.AuditionResultXML), "", False)
         Else
             DisplayErrorMessage("Get AuditionApplicant AuditionResultXML", ResultContext.ErrorContext)
         End If

@@ -15,14 +15,14 @@ Partial Public Class AuditionApplicantViewModel
 #Region "LoadListLookups"
 
   ''' <summary>
-  ''' Only the AuditionType value does any work. Other enum values return without loading
+  ''' Only the ContactTag value does any work. Other enum values return without loading
   ''' anything.
   ''' </summary>
   Public Async Function LoadListLookups(ByVal ListLookup As vmAuditionApplicantListLookupEnum) As Task
 
     Select Case ListLookup
 
-      Case vmAuditionApplicantListLookupEnum.AuditionType
+      Case vmAuditionApplicantListLookupEnum.ContactTag
         ' The tag list loads once and is then reused. A failed load leaves it Nothing, so a
         ' later call retries.
         If Me.ContactTagLK Is Nothing Then

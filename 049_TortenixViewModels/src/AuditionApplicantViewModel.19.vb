@@ -88,7 +88,7 @@ Partial Public Class AuditionApplicantViewModel
       End If
 
       RaisePropertyChanged(NameOf(AuditionApplicantItemViewModelCollection))
-      AuditionApplicantItemViewModelCollection.RaisePropertyChanged(NameOf(AuditionApplicantItemViewModelCollection.vmFilteredLK))
+      AuditionApplicantItemViewModelCollection.RaisePropertyChanged(NameOf(AuditionApplicantItemViewModelCollection.vmFilteredList))
     Else
       For Each AuditionApplicantItemViewModel In AuditionApplicantItemViewModelCollection.vmList
         Dim ctx = Await AuditionApplicantItemViewModel.GetItem(0)
@@ -104,6 +104,15 @@ Partial Public Class AuditionApplicantViewModel
 
   Public Enum vmAuditionApplicantListLookupEnum
     ContactTag
+  End Enum
+
+  ''' <summary>
+  ''' The applicant card's tabs, in their order: the applicant's details, then the audition
+  ''' items applied for.
+  ''' </summary>
+  Private Enum CustomTabItems
+    ApplicantDetails = 0
+    AuditionItems = 1
   End Enum
 
 End Class

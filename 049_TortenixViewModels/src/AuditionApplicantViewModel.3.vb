@@ -645,7 +645,7 @@ Partial Public Class AuditionApplicantViewModel
         ItemTypeDsc = "AuditionApplicants"
         ' Design mode skips the menu and toolbar.
         If Not Bootstrapper.isDesignMode Then DefineMenuToolBar()
-        AuditionApplicantItemViewModelCollection = New AuditionApplicantItemViewModelCollection(ParentRecordCardViewModel, ParentContainerViewModel, Me, True)
+        AuditionApplicantItemViewModelCollection = New AuditionApplicantItemViewModelCollection(ParentCollection.ParentRecordCardViewModel, ParentContainerViewModel, Me, True)
         ' Adding or removing audition items reaches LinkedTable_CollectionChanged through this
         ' handler.
         AddHandler AuditionApplicantItemViewModelCollection.vmList.CollectionChanged, AddressOf LinkedTable_CollectionChanged

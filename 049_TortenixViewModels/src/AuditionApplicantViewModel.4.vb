@@ -320,9 +320,10 @@ Partial Public Class AuditionApplicantViewModel
         Get
             ' When the owning record card is exactly an AuditionViewModel (a subclass does not
             ' match), that card's own audition is returned, and the Audition ID and the cached
-            ' entry are ignored.
-            If ParentCollection IsNot Nothing AndAlso ParentCollection.ParentRecordCardViewModel IsNot Nothing AndAlso ParentCollection.ParentRecordCardViewModel.GetType Is GetType(AuditionViewModel) Then
-                Return DirectCast(ParentCollection.ParentRecordCardViewModel, AuditionViewModel).LKAuditionViewModel
+            ' entry are ignored. V5 holds no audition record card of its own, so the card is
+            ' known by its type name and read late-bound.
+            If ParentCollection IsNot Nothing AndAlso ParentCollection.ParentRecordCardViewModel IsNot Nothing AndAlso ParentCollection.ParentRecordCardViewModel.GetType.Name = "AuditionViewModel" Then
+                Return CObj(ParentCollection.ParentRecordCardViewModel).LKAuditionViewModel
             Else
                 ' Returns Nothing when the list that would be searched is missing. The parent
                 ' collection's list is used when attached, and this instance's AuditionLK

@@ -30,7 +30,7 @@ Partial Public Class AuditionApplicantViewModelCollection
     Dim dpStudyItem As New StudyItemProxy()
     ' Items are fetched once and shared by every applicant added below. A failed fetch returns
     ' before any applicant is loaded or added.
-    Dim dpStudyItemReply As ServerModelListReplyContext(Of StudyItemModel) = Await dpStudyItem.GetStudyItemByStudyAsync(LKStudyViewModel.ID, False)
+    Dim dpStudyItemReply As ServerModelListReplyContext(Of StudyItemModel) = Await dpStudyItem.GetStudyItemModelListByStudyAsync(LKStudyViewModel.ID)
     If Not dpStudyItemReply.Success Then
       result.SetError(dpStudyItemReply.ErrorContext, "")
       Return result

@@ -40,6 +40,13 @@ Partial Public Class AuditionApplicantViewModelCollection
 
   End Function
 
+  ''' <summary>
+  ''' With the filter off, every row shows except the deleted ones.
+  ''' </summary>
+  Private Function ShowRowInGrid(a As IPupilActivityViewModel) As Boolean
+    Return CType(a, AuditionApplicantViewModel).ObjectState <> ObjectStateEnum.Deleted
+  End Function
+
   Public Overrides Async Function DropExecuteAsync(DropDetail As DropDetail) As Task
 
     ' The exact runtime type is compared, so a subclass of LKStudyViewModel or LKGroupViewModel
@@ -48,9 +55,8 @@ Partial Public Class AuditionApplicantViewModelCollection
       ' Runs on a thread-pool thread, so DropExecute returns before this work finishes.
       Task.Run(Async Function()
                  Dim mLKStudyViewModel As LKStudyViewModel = CType(DropDetail.DestinationDataContext, LKStudyViewModel)
-                 ' Collects the study items of every selected study group; an item found in
-                 ' several selected groups appears once per group.
-                 Dim mStudyItemModelList As List(Of StudyItemModel) = (From sg In mLKStudyViewModel.StudyGroupViewModelCollection Where sg.IsSelected From item In sg.StudyGroupItemViewModelCollection From si In mLKStudyViewModel.StudyItemViewModelCollection Where si.ID = item.StudyItem Select CType(si.ItemModelBase, StudyItemModel)).ToList
+                 ' Collects the study items of the study dropped on.
+                 Dim mStudyItemModelList As List(Of StudyItemModel) = (Await New StudyItemProxy().GetStudyItemModelListByStudyAsync(mLKStudyViewModel.ID)).ModelList
 
                End Function)
     ElseIf DropDetail.DestinationDataContext.GetType() Is GetType(LKGroupViewModel) Then

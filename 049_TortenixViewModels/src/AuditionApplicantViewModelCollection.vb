@@ -460,8 +460,9 @@ Partial Public Class AuditionApplicantViewModelCollection
         Get
             ' This is an exact type match, so a subclass of AuditionViewModel gives False. It
             ' throws NullReferenceException when there is no parent record card, as on the
-            ' design-mode instance.
-            Return ParentRecordCardViewModel.GetType Is GetType(AuditionViewModel)
+            ' design-mode instance. V5 holds no audition record card of its own, so the card is
+            ' known by its type name.
+            Return ParentRecordCardViewModel.GetType.Name = "AuditionViewModel"
         End Get
     End Property
     Public Property LKStudyViewModelCollection As LKStudyViewModelCollection

@@ -89,7 +89,7 @@ Public Class LKStudyItemViewModelCollection
 
   Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of ServerReplyContext)
     Dim sip = New StudyItemProxy
-    Dim src = Await sip.StudyItemLookupAsync(Predicate, UseMaster)
+    Dim src = Await sip.StudyItemLookupAsync(Predicate)
     If src.Success Then
       ' A new collection replaces the old one, so the vmLK setter moves the change handler over to
       ' it.
@@ -381,7 +381,7 @@ Public Class LKStudyItemViewModel
   ''' </summary>
   Public Async Function GetItem(ID As Guid) As Task(Of ServerReplyContext)
     Dim sip = New StudyItemProxy
-    Dim srm = Await sip.StudyItemLookupItemAsync(ID, False)
+    Dim srm = Await sip.StudyItemLookupItemAsync(ID)
     If Not srm.Success Then
       Return srm.ToServerReplyContext
     Else

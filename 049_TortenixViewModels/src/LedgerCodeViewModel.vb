@@ -462,8 +462,8 @@ Public Class LedgerCodeViewModel
 						Dim LKVMC As LKLedgerCodeViewModelCollection = Nothing
 						' The on-screen list is only touched when the console is currently
 						' showing ledger codes. Otherwise LKVMC stays Nothing.
-						If TypeOf ConsoleViewModel.CollectionDisplayContainerViewModel.LKViewModelCollection Is LKLedgerCodeViewModelCollection Then
-							LKVMC = ConsoleViewModel.CollectionDisplayContainerViewModel.LKViewModelCollection
+						If TypeOf EnsembleViewModel.ConsoleViewModel.CollectionDisplayContainerViewModel.LKViewModelCollection Is LKLedgerCodeViewModelCollection Then
+							LKVMC = EnsembleViewModel.ConsoleViewModel.CollectionDisplayContainerViewModel.LKViewModelCollection
 						End If
 
 						Reply = Await AfterUpdateUserCode()

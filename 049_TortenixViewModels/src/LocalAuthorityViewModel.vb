@@ -354,8 +354,8 @@ Public Class LocalAuthorityViewModel
             Dim vmLK As LKLocalAuthorityViewModelCollection = Nothing
             ' The shared lookup list is only kept in step when the console is showing a local
             ' authority list. Otherwise vmLK stays Nothing and only the sync store is updated.
-            If TypeOf ConsoleViewModel.CollectionDisplayContainerViewModel.LKViewModelCollection Is LKLocalAuthorityViewModelCollection Then _
-            vmLK = ConsoleViewModel.CollectionDisplayContainerViewModel.LKViewModelCollection
+            If TypeOf EnsembleViewModel.ConsoleViewModel.CollectionDisplayContainerViewModel.LKViewModelCollection Is LKLocalAuthorityViewModelCollection Then _
+            vmLK = EnsembleViewModel.ConsoleViewModel.CollectionDisplayContainerViewModel.LKViewModelCollection
             retval = Await AfterUpdateUserCode()
             If retval.Success Then
               ''remove modified status from record

@@ -83,6 +83,20 @@ Partial Public MustInherit Class PupilActivityViewModel
 
 #End Region
 
+#Region " Initialisation "
+
+    ''' <summary>
+    ''' The set-up every pupil activity row shares: the row hangs off its activity collection,
+    ''' which the debtor, booker and invoice loaders below read, and the list item's own set-up
+    ''' runs.
+    ''' </summary>
+    Protected Sub PupilActivityViewModelInitialisation(ParentCollection As PupilActivityViewModelCollection)
+        If ParentCollection IsNot Nothing Then ParentListCollection = ParentCollection
+        MyBase.InitialiseViewModel()
+    End Sub
+
+#End Region
+
 #Region " Debtor, booker and invoices "
 
     Private ReadOnly Property ActivityCollection As PupilActivityViewModelCollection

@@ -920,7 +920,7 @@ Partial Public Class StudyItemViewModel
 
         Me.BeforeGetItem()
         Dim StudyItemProxy As New StudyItemProxy
-        Dim Response As ServerModelReplyContext(Of StudyItemModel) = Await StudyItemProxy.GetStudyItemAsync(Me.ID, False)
+        Dim Response As ServerModelReplyContext(Of StudyItemModel) = Await StudyItemProxy.GetStudyItemModelAsync(Me.ID)
         If Response.Success Then
             ' A successful reply without a model is turned into a failure with a not-found message
             ' carrying the ID.
@@ -970,7 +970,7 @@ Partial Public Class StudyItemViewModel
             ResultContext = Await Me.BeforeUpdateUserCode()
             If ResultContext.Success
                 Dim  StudyItemProxy As New StudyItemProxy
-                ResultContext = Await StudyItemProxy.UpdateStudyItemAsync(Me.ItemModel, False)
+                ResultContext = Await StudyItemProxy.UpdateStudyItemModelAsync(Me.ItemModel)
                 If ResultContext.Success
     'TemplateSection Custom AfterUpdate begin
                     ResultContext = Await Me.AfterUpdateUserCode()
@@ -992,22 +992,14 @@ Partial Public Class StudyItemViewModel
 
 
     Public Async Function UpdateLKData(StudyItemProxy As StudyItemProxy) As Task
-        ' An added or modified model sends all six fields as a sync record, and a deleted one
-        ' sends only its StudyItem key. A model that is neither sends nothing.
+        ' An added or modified model is sent to the sync store (the study item proxy keeps whole
+        ' models there), and a deleted one sends only its StudyItem key. A model that is neither
+        ' sends nothing.
         If Me.ItemModel.WasAddedOrModified Then
-            Dim SyncModel As New syncStudyItemModel With {
-                .StudyItem = Me.StudyItem,
-                .StudyItemDsc = Me.StudyItemDsc,
-                .Study = Me.Study,
-                .Cost = Me.Cost,
-                .StudyItemType = Me.StudyItemType,
-                .LedgerCode = Me.LedgerCode
-            }
-
-            Await StudyItemProxy.UpdateStudyItemToSyncAsync(True, SyncModel, False)
+            Await StudyItemProxy.UpdateStudyItemToSyncAsync(True, Me.ItemModel)
         Else
             If Me.ItemModel.WasDeleted Then
-                Await StudyItemProxy.DeleteStudyItemToSyncAsync(True, Me.StudyItem, False)
+                Await StudyItemProxy.DeleteStudyItemToSyncAsync(True, Me.StudyItem)
             End If
         End If
     End Function

@@ -270,7 +270,7 @@ Public Class StudyItemViewModelCollection
         Dim ServerReply As ServerModelReplyContext(Of StudyItemModel)
 
         Dim dp = New StudyItemProxy
-        ServerReply = Await dp.GetStudyItemAsync(ID, False)
+        ServerReply = Await dp.GetStudyItemModelAsync(ID)
 
         If ServerReply.Success Then
             If ServerReply.Model IsNot Nothing Then
@@ -297,7 +297,7 @@ Public Class StudyItemViewModelCollection
 
     Async Function GetItemsByLedgerCode(ByVal LedgerCode As Guid) As Task(Of ServerModelListReplyContext(Of StudyItemModel))
         Dim dp = New StudyItemProxy
-        Dim ServerReply = Await dp.GetStudyItemByLedgerCodeAsync(LedgerCode, False)
+        Dim ServerReply = Await dp.GetStudyItemModelListByLedgerCodeAsync(LedgerCode)
         ' Lookups below are loaded whether or not this reply succeeded.
         LoadList(ServerReply)
 
@@ -310,7 +310,7 @@ Public Class StudyItemViewModelCollection
 
     Async Function GetItemsByStudy(ByVal Study As Guid) As Task(Of ServerModelListReplyContext(Of StudyItemModel))
         Dim dp = New StudyItemProxy
-        Dim ServerReply = Await dp.GetStudyItemByStudyAsync(Study, False)
+        Dim ServerReply = Await dp.GetStudyItemModelListByStudyAsync(Study)
         LoadList(ServerReply)
 
         If Not IsDependancyViewModel Then
@@ -329,34 +329,26 @@ Public Class StudyItemViewModelCollection
         Dim dp As New StudyItemProxy
 
         'Add, Update and Delete the items of this list
-        Dim EditList As New List(Of syncStudyItemModel)
+        Dim EditList As New List(Of StudyItemModel)
         Dim DeleteList As New List(Of Guid)
         For Each StudyItemVM In vmList.Where(Function(x) x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.IsAddedOrModifiedOrDeleted)
             ' An item whose lookup has ModifyProperties set goes to the edit list even if it is
             ' also marked deleted, so it never reaches the delete list.
             If StudyItemVM.LKStudyItemViewModel IsNot Nothing AndAlso StudyItemVM.LKStudyItemViewModel.ModifyProperties Then
-                Dim vm As New Tortenix.Models.syncStudyItemModel
-                With vm
-                    .StudyItem = StudyItemVM.StudyItem
-                    .StudyItemDsc = StudyItemVM.StudyItemDsc
-                    .Study = StudyItemVM.Study
-                    .Cost = StudyItemVM.Cost
-                    .StudyItemType = StudyItemVM.StudyItemType
-                    .LedgerCode = StudyItemVM.LedgerCode
-                End With
-                EditList.Add(vm)
+                ' The study item proxy keeps whole models in the sync store.
+                EditList.Add(StudyItemVM.ItemModel)
             ElseIf StudyItemVM.ItemModelBase.IsDeleted Then
                 DeleteList.Add(StudyItemVM.StudyItem)
             End If
         Next
         If EditList.Count > 0 Then
-            ServerReply = Await dp.UpdateStudyItemListToSyncAsync(True, EditList, False)
+            ServerReply = Await dp.UpdateStudyItemListToSyncAsync(True, EditList)
             If Not ServerReply.Success Then
                 Return ServerReply 'Failure
             End If
         End If
         If DeleteList.Count > 0 Then
-            ServerReply = Await dp.DeleteStudyItemListToSyncAsync(True, DeleteList, False)
+            ServerReply = Await dp.DeleteStudyItemListToSyncAsync(True, DeleteList)
             If Not ServerReply.Success Then
                 Return ServerReply 'Failure
             End If
@@ -365,11 +357,11 @@ Public Class StudyItemViewModelCollection
         ' This includes deleted items as well as added and modified ones.
         Dim ItemList As List(Of StudyItemModel) = (From i In vmList Where i.ItemModelBase IsNot Nothing AndAlso i.ItemModelBase.IsAddedOrModifiedOrDeleted Select i.ItemModel).ToList
         If ItemList.Count > 0 Then
-            ServerReply = Await dp.UpdateStudyItemListAsync(ItemList, False)
+            ServerReply = Await dp.UpdateStudyItemModelListAsync(ItemList)
             If ServerReply.Success Then
                 'Update each LKViewModels Models
                 For Each vm In vmList.Where(Function(x) x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.WasAddedOrModified)
-                    Dim StudyItemLkModelReply = Await dp.StudyItemLookupItemAsync(vm.StudyItem, False)
+                    Dim StudyItemLkModelReply = Await dp.StudyItemLookupItemAsync(vm.StudyItem)
                     If StudyItemLkModelReply.Success AndAlso vm.LKStudyItemViewModel IsNot Nothing Then
                         vm.LKStudyItemViewModel.LKStudyItemModel = StudyItemLkModelReply.Model
                     End If

@@ -3077,7 +3077,7 @@ Public Class StudyMemberItemViewModel
             Dim Proxy As New StudyItemProxy
             ' Because of ConfigureAwait(False), the code after this await, including the
             ' PropertyChanged calls, may run on a thread-pool thread.
-            Dim Reply = Await Proxy.StudyItemLookupAsync("", False).ConfigureAwait(False)
+            Dim Reply = Await Proxy.StudyItemLookupAsync("").ConfigureAwait(False)
             Dim LKList As New List(Of LKStudyItemViewModel)
             If Reply.Success Then
                 For Each rec In Reply.ModelList

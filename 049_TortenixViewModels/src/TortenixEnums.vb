@@ -51,6 +51,7 @@ Public Class TortenixEnums
         Booker = ContactCategoryBooker
         Prospect = ContactCategoryProspect
         Pupil = ContactCategoryPupil
+        TuitionStudent = ContactCategoryPupil
         Repairer = ContactCategoryRepairer
 
     End Enum

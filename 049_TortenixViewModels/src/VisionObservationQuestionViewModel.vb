@@ -1800,7 +1800,7 @@ Inherits RecordCardBaseViewModel(Of VisionObservationQuestionModel)
                         ' The lookup collection is used only when the console is showing a
                         ' collection of this type. With any other collection it stays Nothing, and
                         ' the lookup-list updates below are skipped.
-                        If TypeOf ConsoleViewModel.CollectionDisplayContainerViewModel.LKViewModelCollection Is LKVisionObservationQuestionViewModelCollection Then VisionObservationQuestionCollection = ConsoleViewModel.CollectionDisplayContainerViewModel.LKViewModelCollection
+                        If TypeOf EnsembleViewModel.ConsoleViewModel.CollectionDisplayContainerViewModel.LKViewModelCollection Is LKVisionObservationQuestionViewModelCollection Then VisionObservationQuestionCollection = EnsembleViewModel.ConsoleViewModel.CollectionDisplayContainerViewModel.LKViewModelCollection
 
                         ' AfterUpdateUserCode runs after the server update succeeds but before
                         ' Modified is cleared. If it fails, the record stays marked as modified,

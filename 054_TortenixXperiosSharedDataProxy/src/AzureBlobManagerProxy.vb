@@ -179,6 +179,31 @@ Public Class AzureBlobManagerProxy
         Return ReplyContext
     End Function
 
+    ''' <summary>
+    ''' Uploads a local file under a blob name of the caller's choosing (the contact activity
+    ''' attachments are stored under their own ID); the content type comes from the local file.
+    ''' </summary>
+    Public Async Function SaveFileAsync(ByVal AzureStoreAccount As AzureStoreAccountEnum, ByVal CustomerNo As Integer, ByVal FolderName As String, ByVal BlobName As String, ByVal FilePath As String, ByVal CancellationToken As CancellationToken, Optional ByVal progressHandler As System.Progress(Of Long) = Nothing) As Task(Of ServerReplyContext)
+        Dim ReplyContext As ServerObjectReplyContext(Of String) = Await GetConnectionStringAsync(AzureStoreAccount)
+        Try
+            Dim BlobContainerClient As New BlobContainerClient(ReplyContext.ReplyObject, CStr(CustomerNo))
+            Await BlobContainerClient.CreateIfNotExistsAsync()
+            Dim BlobClient As BlobClient = BlobContainerClient.GetBlobClient(Path.Combine(FolderName, BlobName))
+            Dim options = New BlobUploadOptions() With {
+                .ProgressHandler = progressHandler,
+                .Conditions = Nothing,
+                .HttpHeaders = New BlobHttpHeaders() With {.ContentType = MimeTypeMap.GetExtensionMimeType(Path.GetExtension(FilePath))}
+            }
+            Dim UploadResponse As Azure.Response(Of BlobContentInfo) = Await BlobClient.UploadAsync(FilePath, options, CancellationToken)
+            If (UploadResponse.GetRawResponse.Status <> 201) Then
+                ReplyContext.SetError("Save File", New Exception("Upload Failed"))
+            End If
+        Catch ex As Exception
+            ReplyContext.SetError("Save File", ex)
+        End Try
+        Return ReplyContext
+    End Function
+
     Public Async Function SaveFileToBlobAsync(ByVal AzureStoreAccount As AzureStoreAccountEnum, ByVal FileName As String, ByVal ContainerName As String, ByVal FolderName As String, ByVal BlobName As String, ByVal BlobCreateOption As BlobCreateOptionEnum) As Task(Of ServerReplyContext)
         Dim ReplyContext As New ServerReplyContext
         Try

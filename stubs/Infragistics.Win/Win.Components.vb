@@ -228,6 +228,9 @@ Namespace Infragistics.Win.UltraWinSpellChecker
         Public Sub ShowSpellCheckDialog(owner As IWin32Window, control As Object)
             RaiseEvent SpellCheckComplete(Me, EventArgs.Empty)
         End Sub
+        Public Sub ShowSpellCheckDialog(control As Object)
+            ShowSpellCheckDialog(ContainingControl, control)
+        End Sub
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
         End Sub
         Public Sub EndInit() Implements ISupportInitialize.EndInit

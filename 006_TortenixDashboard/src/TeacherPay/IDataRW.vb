@@ -37,7 +37,7 @@ Namespace Tuition
             dSetProgressValue.DynamicInvoke(0)
             dsetStatusText.DynamicInvoke(String.Format("Searching for pupils ({0}/{1})", 0, Count))
 
-            Dim tblParameterEducation = Insight.ParameterEducation.tblParameterEducation(ConnectionKey)
+            Dim tblParameterEducation = Tortenix.Dashboard.ParameterEducation.tblParameterEducation(ConnectionKey)
 
             Using PupilDB As New Pupil(ConnectionKey)
                 For Each dtoTuitionBateItem In TuitionBatchList
