@@ -111,7 +111,7 @@ Partial Public Class AuditionApplicantViewModel
     If Me.AuditionApplicantItemViewModelCollection Is Nothing Then
       ' The collection is built only once. Later calls reload each existing item instead, so
       ' that edits made through the item lines are kept in the same collection.
-      Me.AuditionApplicantItemViewModelCollection = New AuditionApplicantItemViewModelCollection(Me.ParentCollection.ParentUpdateableViewModel, Me, Me.ParentCollection.ParentContainerViewModel, True)
+      Me.AuditionApplicantItemViewModelCollection = New AuditionApplicantItemViewModelCollection(Me.ParentCollection.ParentUpdateableViewModel, Me, True)
       Dim oresponseProducLine As ServerModelListReplyContext(Of AuditionApplicantItemModel) = Await Me.AuditionApplicantItemViewModelCollection.GetItemsByAuditionApplicantAsync(Me.AuditionApplicant)
       If Not oresponseProducLine.Success Then
         Call BaseViewModel.DisplayErrorMessage("LoadAsync Audition Applicant Items", oresponseProducLine.ErrorContext, Nothing)

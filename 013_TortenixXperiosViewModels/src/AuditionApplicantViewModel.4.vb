@@ -46,7 +46,7 @@ Partial Public Class AuditionApplicantViewModel
     ''' the view model is optionally registered with the parent list. The child item and time-slot
     ''' collections are created before InitialiseViewModel runs.
     ''' </summary>
-    Public Sub New(ParentCollection As ListCollectionBase, Attach As Boolean, ItemModel As IBaseModel, Optional LKViewModel As ILKBaseViewModel = Nothing, Optional ComplexViewModel As Boolean = False)
+    Public Sub New(ParentCollection As AuditionApplicantViewModelCollection, Attach As Boolean, ItemModel As IBaseModel, Optional LKViewModel As ILKBaseViewModel = Nothing, Optional ComplexViewModel As Boolean = False)
         ParentListCollection = ParentCollection
         ' ParentCollection may be Nothing, and ParentViewModel is then Nothing as well.
         ParentViewModel = ParentCollection?.ParentViewModel

@@ -355,7 +355,7 @@ Public Class CampaignViewModel
 							' An existing entry, matched on the Campaign ID, gets the fresh
 							' model in place. If none matches, nothing is added.
 							Dim LKViewModel = LKCampaignViewModelCollection.VMLK.
-										   Where(Function(Item) Item.Campaign = Me.Campaign).
+										   Where(Function(Item) Item.ID = Me.Campaign).
 										   FirstOrDefault
 							If LKViewModel Is Nothing Then Exit Function
 							LKViewModel.LKCampaignModel = LKModel
@@ -368,7 +368,7 @@ Public Class CampaignViewModel
 			Dim LKViewModel As LKCampaignViewModel = Nothing
 			If LKCampaignViewModelCollection IsNot Nothing Then
 				LKViewModel = LKCampaignViewModelCollection.VMLK.
-							  Where(Function(Item) Item.Campaign = Me.Campaign).
+							  Where(Function(Item) Item.ID = Me.Campaign).
 							  FirstOrDefault
 				Dim LKModel = LKViewModel.LKCampaignModel
 				LKCampaignViewModelCollection.VMLK.Remove(LKViewModel)

@@ -84,7 +84,7 @@ ExitFunction:
     As Task(Of ServerReplyContext)
 
         'load Dependant Tables
-        If IncludeDependantsMask And IncludeDependantsEnum.VenueRoom Then
+        If IncludeDependantsMask And CentreDependantEnum.VenueRoomModel Then
             Await VenueRoomViewModelCollection.LoadDependantListAsync(ItemModel.VenueRoomModels)
             VenueRoomViewModelCollection.RefreshCollectionList(DataEnums.SetCurrentRecordEnum.ApplyFilter)
         End If

@@ -234,11 +234,11 @@ Partial Public Class ConfigurationViewModel
             ' result, so it formats as "". Any integer outside the three enum members also gives
             ' "".
             Select Case Me.EducationMode
-                Case Xperios.Models.ConfigurationModel.EducationModes.Mixed
+                Case Xperios.Models.ConfigurationModel.EducationModeEnum.MixedMode
                     Result = "Mixed Mode"
-                Case Xperios.Models.ConfigurationModel.EducationModes.Adult
+                Case Xperios.Models.ConfigurationModel.EducationModeEnum.AdultMode
                     Result = "Adult Mode"
-                Case Xperios.Models.ConfigurationModel.EducationModes.Child
+                Case Xperios.Models.ConfigurationModel.EducationModeEnum.ChildMode
                     Result = "Child Mode"
                 Case Else
                     Result = ""
@@ -540,15 +540,15 @@ Partial Public Class ConfigurationViewModel
             ' A null or unrecognised EducationSystem value formats as "". NI is the only member
             ' whose display text differs from its enum name, and it shows as "Northern Ireland".
             Select Case Me.EducationSystem
-                Case Xperios.Models.ConfigurationModel.EduSystem.English
+                Case Xperios.Models.ConfigurationModel.EducationSystemEnum.English
                     Result = "English"
-                Case Xperios.Models.ConfigurationModel.EduSystem.Scottish
+                Case Xperios.Models.ConfigurationModel.EducationSystemEnum.Scottish
                     Result = "Scottish"
-                Case Xperios.Models.ConfigurationModel.EduSystem.Eire
+                Case Xperios.Models.ConfigurationModel.EducationSystemEnum.Eire
                     Result = "Eire"
-                Case Xperios.Models.ConfigurationModel.EduSystem.USA
+                Case Xperios.Models.ConfigurationModel.EducationSystemEnum.USA
                     Result = "USA"
-                Case Xperios.Models.ConfigurationModel.EduSystem.NI
+                Case Xperios.Models.ConfigurationModel.EducationSystemEnum.NI
                     Result = "Northern Ireland"
                 Case Else
                     Result = ""

@@ -66,4 +66,19 @@ Partial Public Class ConsultationEventBookingViewModel
         End Set
     End Property
 
+    ' The entries above are read by key when first needed; a failed read leaves them empty.
+    Public Async Function EnsureContactID_ContactLKLoadedAsync() As Task
+        If ContactID_ContactLK Is Nothing OrElse ContactID_ContactLK.ID <> ContactID Then
+            Dim Reply = Await New ContactProxy(UseMaster).ContactLookupItemAsync(ContactID)
+            If Reply.Success Then ContactID_ContactLK = New LKContactViewModel With {.LKContactModel = Reply.Model}
+        End If
+    End Function
+
+    Public Async Function EnsureTuitionApplicant_TuitionApplicantLKLoadedAsync() As Task
+        If TuitionApplicant_TuitionApplicantLK Is Nothing OrElse TuitionApplicant_TuitionApplicantLK.ID <> TuitionApplicant Then
+            Dim Reply = Await New TuitionApplicantProxy(UseMaster, False).TuitionApplicantLookupItemAsync(TuitionApplicant)
+            If Reply.Success Then TuitionApplicant_TuitionApplicantLK = New LKTuitionApplicantViewModel With {.LKTuitionApplicantModel = Reply.Model}
+        End If
+    End Function
+
 End Class

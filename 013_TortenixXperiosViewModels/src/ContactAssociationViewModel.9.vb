@@ -22,10 +22,10 @@ Partial Public Class ContactAssociationViewModel
             Dim JobRoleList As New List(Of LKJobRoleViewModel)
             ' If JobRolelookup fetched successfully then extract details and add to JobRole
             If JobRoleListReply.Success Then
-                For Each JobRole In JobRoleListReply.ModelList
+                For Each JobRoleItem In JobRoleListReply.ModelList
                     ' insert JobRole into collection
                     JobRoleList.Add(New LKJobRoleViewModel With {
-                        .LKJobRoleModel = JobRole
+                        .LKJobRoleModel = JobRoleItem
                     })
                 Next
                 JobRoleLK = JobRoleList
@@ -43,10 +43,10 @@ Partial Public Class ContactAssociationViewModel
             Dim PersonaList As New List(Of LKPersonaViewModel)
             ' If Personalookup fetched successfully then extract details and add to Persona
             If PersonaListReply.Success Then
-                For Each Persona In PersonaListReply.ModelList
+                For Each PersonaItem In PersonaListReply.ModelList
                     ' insert Persona into collection
                     PersonaList.Add(New LKPersonaViewModel With {
-                        .LKPersonaModel = Persona
+                        .LKPersonaModel = PersonaItem
                     })
                 Next
                 PersonaLK = PersonaList
@@ -64,11 +64,18 @@ Partial Public Class ContactAssociationViewModel
     End Function
 
     Public Async Function EnsureChildContactID_ContactLKLoadedAsync() As Task
-        Await CHILDMODEL_ContactID.EnsureLookupsLoadedAsync
+        ' The child contact's lookup entry is read once per key; a failed read leaves it empty.
+        If ChildContactID_ContactLK Is Nothing OrElse ChildContactID_ContactLK.ID <> ChildContactID Then
+            Dim Reply = Await New ContactProxy(Me.UseMaster).ContactLookupItemAsync(ChildContactID)
+            If Reply.Success Then ChildContactID_ContactLK = New LKContactViewModel With {.LKContactModel = Reply.Model}
+        End If
     End Function
 
     Public Async Function EnsureContactID_ContactLKLoadedAsync() As Task
-        Await CONTACT_ContactID.EnsureLookupsLoadedAsync
+        If ContactID_ContactLK Is Nothing OrElse ContactID_ContactLK.ID <> ContactID Then
+            Dim Reply = Await New ContactProxy(Me.UseMaster).ContactLookupItemAsync(ContactID)
+            If Reply.Success Then ContactID_ContactLK = New LKContactViewModel With {.LKContactModel = Reply.Model}
+        End If
     End Function
 
     Public Overrides Async Function InitialiseDataloadAsync() As Task(Of ServerReplyContext)

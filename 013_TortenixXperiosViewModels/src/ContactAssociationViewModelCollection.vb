@@ -348,10 +348,10 @@ Public Class ContactAssociationViewModelCollection
             ' JobRoleLK must be loaded before this is read. Archived roles are left out and
             ' the shared (None) entry is always added last. Each read builds a new list, but
             ' the (None) entry is the same instance every time.
-            Dim AvailableJobRoleLKWithNoneOption As List(Of LKJobRoleViewModel) = JobRoleLK.Where(Function(x) Not x.IsArchive).ToList
-            AvailableJobRoleLKWithNoneOption.Add(NoneLKJobRoleViewModel)
+            Dim Result As List(Of LKJobRoleViewModel) = JobRoleLK.Where(Function(x) Not x.Archive).ToList
+            Result.Add(NoneLKJobRoleViewModel)
 
-            Return AvailableJobRoleLKWithNoneOption
+            Return Result
         End Get
     End Property
 
@@ -359,10 +359,10 @@ Public Class ContactAssociationViewModelCollection
         Get
             ' PersonaLK must be loaded before this is read. Archived personas are left out and
             ' the shared (None) entry is always added last.
-            Dim AvailablePersonaLKWithNoneOption As List(Of LKPersonaViewModel) = PersonaLK.Where(Function(x) Not x.IsArchive).ToList
-            AvailablePersonaLKWithNoneOption.Add(NoneLKPersonaViewModel)
+            Dim Result As List(Of LKPersonaViewModel) = PersonaLK.Where(Function(x) Not x.Archive).ToList
+            Result.Add(NoneLKPersonaViewModel)
 
-            Return AvailablePersonaLKWithNoneOption
+            Return Result
         End Get
     End Property
 #End Region

@@ -21,9 +21,9 @@ Partial Public Class ContactLedgerViewModelCollection
             If Not reply.Success Then Return reply.ToServerReplyContext
 
             For Each DLInvoiceStub In reply.ModelList
-                ' Entries whose Identity is already listed are skipped, so overlapping lookups
+                ' Entries whose TransID is already listed are skipped, so overlapping lookups
                 ' never add a second view model for the same transaction.
-                If Not VmList.Any(Function(vm) vm.Identity = DLInvoiceStub.Identity) Then
+                If Not VmList.Any(Function(vm) vm.TransID = DLInvoiceStub.TransID) Then
                     Dim dlInvoiceVmStub As New DLInvoiceViewModel(Me,
                                                                         True,
                                                                         Nothing,
@@ -55,7 +55,7 @@ Partial Public Class ContactLedgerViewModelCollection
                 reply = Await server.DLInvoiceLookupItemAsync(TransID)
                 If Not reply.Success Then Return reply.ToServerReplyContext
 
-                If Not VmList.Any(Function(vm) vm.Identity = reply.Model.Identity) Then
+                If Not VmList.Any(Function(vm) vm.TransID = reply.Model.TransID) Then
                     Dim dlInvoiceVmStub As New DLInvoiceViewModel(Me,
                                                                         True,
                                                                         Nothing,
@@ -91,7 +91,7 @@ Partial Public Class ContactLedgerViewModelCollection
             If Not reply.Success Then Return reply.ToServerReplyContext
 
             For Each DLInvoiceStub In reply.ModelList
-                If Not VmList.Any(Function(vm) vm.Identity = DLInvoiceStub.Identity) Then
+                If Not VmList.Any(Function(vm) vm.TransID = DLInvoiceStub.TransID) Then
                     Dim dlInvoiceVmStub As New DLInvoiceViewModel(Me,
                                                                            True,
                                                                            Nothing,
@@ -119,7 +119,7 @@ Partial Public Class ContactLedgerViewModelCollection
                 reply = Await server.DLAdjustmentLookupItemAsync(TransID)
                 If Not reply.Success Then Return reply.ToServerReplyContext
 
-                If Not VmList.Any(Function(vm) vm.Identity = reply.Model.Identity) Then
+                If Not VmList.Any(Function(vm) vm.TransID = reply.Model.TransID) Then
                     Dim dlAdjustmentVmStub As New DLAdjustmentViewModel(Me,
                                                                True,
                                                                Nothing,

@@ -417,7 +417,7 @@ Public Class CreditReasonViewModel
                 Else
                     If LKCreditReasonViewModelCollection Is Nothing Then Return
                     If LKCreditReasonViewModelCollection.VMLK Is Nothing Then Return
-                    Dim Existing As LKCreditReasonViewModel = LKCreditReasonViewModelCollection.VMLK.Where(Function(x) x.CreditReason = Me.CreditReason).FirstOrDefault
+                    Dim Existing As LKCreditReasonViewModel = LKCreditReasonViewModelCollection.VMLK.Where(Function(x) x.ID = Me.CreditReason).FirstOrDefault
                     If Existing Is Nothing Then Return
                     Existing.LKCreditReasonModel = LKModel
                 End If
@@ -429,7 +429,7 @@ Public Class CreditReasonViewModel
 
                 ' Deleting removes the entry. An empty filtered list then clears the current
                 ' item; otherwise the selection is reset with -1.
-                LViewModel = LKCreditReasonViewModelCollection.VMLK.Where(Function(x) x.CreditReason = Me.CreditReason).FirstOrDefault
+                LViewModel = LKCreditReasonViewModelCollection.VMLK.Where(Function(x) x.ID = Me.CreditReason).FirstOrDefault
                 Dim LKModel As LKCreditReasonModel = LViewModel.LKCreditReasonModel
 
                 LKCreditReasonViewModelCollection.VMLK.Remove(LViewModel)

@@ -11,7 +11,7 @@ Partial Public Class DLInvoiceViewModel
     Public Overloads Async Function LoadCardTransactionSchedulesAsync() As Task(Of ServerReplyContext)
         If Not Me.CardTransactionsLoaded Then
 
-            For Each itm In Me.RelatedTransactions.Where(Function(x) x.TransType = DataEnums.TransTypeEnum.DLReceipt)
+            For Each itm In Me.RelatedTransactions.Where(Function(x) x.TransType = DLReceiptViewModel.DLTransType)
                 Dim DLReceipt As DLReceiptViewModel = itm
                 If DLReceipt.CardTransaction IsNot Nothing Then
                     Dim CardReply As ServerObjectReplyContext(Of CardTransactionViewModel) = Await Me.CardTransactionViewModelCollection.GetLookupItemAsync(DLReceipt.CardTransaction)
@@ -23,7 +23,7 @@ Partial Public Class DLInvoiceViewModel
             Next
 
 
-            For Each itm In Me.RelatedTransactions.Where(Function(x) x.TransType = DataEnums.TransTypeEnum.DLRefund)
+            For Each itm In Me.RelatedTransactions.Where(Function(x) x.TransType = DLRefundViewModel.DLTransType)
                 Dim RefundModel As DLRefundViewModel = itm
                 ' Refund lines are fetched only if not yet loaded; the loop below runs over the
                 ' lines either way.
@@ -70,6 +70,12 @@ Partial Public Class DLInvoiceViewModel
         Return New ServerReplyContext
     End Function
 
+    Public ReadOnly Property CardTransactionsVisible As Boolean
+        Get
+            Return CardTransactionViewModelCollection IsNot Nothing AndAlso CardTransactionViewModelCollection.VmList.Count > 0
+        End Get
+    End Property
+
     Public Async Function LoadItemIfRequiredAsync() As Task(Of ServerReplyContext)
         If Me.ItemModel Is Nothing Then
             ' Fetches only when no model is held; otherwise returns an empty success reply.
@@ -79,53 +85,5 @@ Partial Public Class DLInvoiceViewModel
         Return New ServerReplyContext
     End Function
 
-    Public Overrides Async Function RefreshAsync(DependantsMask As Integer) As Task(Of ServerReplyContext)
-        ' Re-fetches the current TransID with the given mask.
-        Return Await Me.GetItemAsync(Me.TransID, DependantsMask)
-    End Function
-
-    Public Overrides Async Function GetItemAsync(ID As Integer, DependantsMask As Integer) As Task(Of ServerReplyContext)
-        ' The mask is stored before the update check and is passed to the server fetch.
-        Me.IncludeDependantsMask = DependantsMask
-
-        ' When no update is required, nothing is fetched and an empty success reply is returned.
-        If Not Await Me.UpdateRequiredAsync() Then
-            Return New ServerReplyContext
-        End If
-
-        ' Lookups are loaded here only when the view model has no parent collection.
-        If Me.ParentCollection Is Nothing Then
-            Me.LookupsLoaded = Await Me.LoadLookupsAsync
-        End If
-
-        Me.BeforeGetItem()
-        ' A successful reply with no model is turned into a failure carrying a "not found"
-        ' message, so callers only need to check Success.
-        Dim ModelReply As ServerModelReplyContext(Of DLInvoiceModel) = Await (New DLInvoiceProxy(Me.UseMaster, False).GetDLInvoiceAsync(ID, Me.IncludeDependantsMask))
-        If ModelReply.Success Then
-            If ModelReply.Model Is Nothing Then
-                ' Result information is cleared so only the error reaches the caller.
-                ModelReply.ResultInformation = ""
-                ModelReply.Success = False
-                ModelReply.ErrorContext = New ErrorContext(String.Format("DLInvoice with ID {0} not found", ID))
-                Return ModelReply.ToServerReplyContext
-            Else
-                Me.ItemModel = ModelReply.Model
-
-                'Add any Asyncronous Loading below this comment
-
-
-                Await Me.LoadLinkedTablesAsync()
-                Await Me.AfterGetItemAsync()
-
-                ' Cleared last, after linked tables and AfterGetItemAsync, so values set while
-                ' loading do not leave the item marked as modified.
-                Me.Modified = False
-            End If
-        End If
-
-        Return ModelReply.ToServerReplyContext
-
-    End Function
 
 End Class

@@ -66,15 +66,15 @@ Partial Public Class DLInvoiceViewModel
       For Each obj In Me.ContactLedgerViewModelCollection.VmList.Where(Function(x) x.ItemModelBase Is Nothing OrElse x.ItemModelBase.IsDeleted = False)
         If obj.InvoiceTransID = Me.TransID Then
           Select Case obj.TransType
-            Case ActiveDebtorTransTypeEnum.RE
+            Case XperiosEnums.TransTypeEnum.DebtorLedgerReceipt
               ReturnVal += obj.TransValue
-            Case ActiveDebtorTransTypeEnum.RF
+            Case XperiosEnums.TransTypeEnum.DebtorLedgerRefund
               ReturnVal += -obj.TransValue
-            Case ActiveDebtorTransTypeEnum.CN
+            Case XperiosEnums.TransTypeEnum.DebtorLedgerCredit
               If obj.Status = "A" Then ReturnVal -= obj.TransValue
-            Case ActiveDebtorTransTypeEnum.JE
+            Case XperiosEnums.TransTypeEnum.DebtorLedgerJournal
               ReturnVal -= obj.TransValue
-            Case ActiveDebtorTransTypeEnum.DN
+            Case XperiosEnums.TransTypeEnum.DebtorLedgerDebit
               ReturnVal += -obj.TransValue
           End Select
         End If

@@ -858,7 +858,7 @@ Partial Public Class DLInvoiceViewModel
 
     End Function
 
-    Public Overrides Function GetItemAsync(Optional IncludeDependantsMask As Integer = ViewModelDependancyEnum.None) As Task(Of ServerReplyContext)
+    Public Overrides Function GetItemAsync(Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
 
         ' Me.ItemModel.ID is read before the call, so a Nothing ItemModel throws here at once
         ' rather than through the returned task.
@@ -866,7 +866,7 @@ Partial Public Class DLInvoiceViewModel
 
     End Function
 
-    Public Overrides Function GetItemAsync(ID As Guid, Optional IncludeDependantsMask As Integer = ViewModelDependancyEnum.None) As Task(Of ServerReplyContext)
+    Public Overrides Function GetItemAsync(ID As Guid, Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
 
         ' Same as the overload above, but takes the ID from the caller instead of from ItemModel.
         GetItemAsync = ViewModelHelper.GetItemAsync_Main(Me.ItemModel, IncludeDependantsMask, Me.Label, ID)

@@ -9,6 +9,8 @@ Partial Public Class DLInvoiceViewModel
 
 
 #Region "Properties"
+    Public Property AssociatedTransactionsLoaded As Boolean = False
+    Public Property CardTransactionsLoaded As Boolean = False
     Public ReadOnly Property DebtorEmailName As String
         Get
             Dim emailName As String = Debtor_Title & " " & Debtor_FirstName & " " & Debtor_LastName
@@ -160,37 +162,16 @@ Partial Public Class DLInvoiceViewModel
                     ' Card transactions are fetched only for a receipt that has a card
                     ' transaction and only while CardTransactionsLoaded is False.
                     If CType(CurrentRelatedTransaction, DLReceiptViewModel).CardTransaction.HasValue AndAlso CardTransactionsLoaded = False Then Task.Run(Async Function()
-                                                                                                                                                              Await CType(CurrentRelatedTransaction, DLReceiptViewModel).LoadCardTransactionsAsync()
+                                                                                                                                                              Await CType(CurrentRelatedTransaction, DLReceiptViewModel).EnsureCardTransactionLoadedAsync()
                                                                                                                                                           End Function)
                 End If
                 If CurrentRelatedTransaction.TransType = DLRefundViewModel.DLTransType Then
                     ' Refund lines are fetched only while the refund reports them as not yet
                     ' loaded.
-                    If CType(CurrentRelatedTransaction, DLRefundViewModel).DLRefundLinesLoaded = False Then Task.Run(Async Function() Await CType(CurrentRelatedTransaction, DLRefundViewModel).LoadLedgerItemLinesAsync())
+                    If CType(CurrentRelatedTransaction, DLRefundViewModel).DLRefundLinesLoaded = False Then Task.Run(Async Function() Await CType(CurrentRelatedTransaction, DLRefundViewModel).DLRefundLineViewModelCollection.GetLookupByTransIDAsync(CurrentRelatedTransaction.TransID, True))
                 End If
             End If
         End Set
-    End Property
-    Public ReadOnly Property ShowRejected_ToolTip As String
-        Get
-            Return _ShowRejected_ToolTip
-        End Get
-    End Property
-    Public ReadOnly Property ShowRejected_Label As String
-        Get
-            Return _ShowRejected_Label
-        End Get
-    End Property
-    Public ReadOnly Property ShowRejected_Visible As Boolean
-        Get
-            ' The list is copied while holding a lock on VmList, and Any then runs on the copy
-            ' rather than on the live list.
-            Dim LinkedJA As List(Of IContactLedgerViewModel)
-            SyncLock ContactLedgerViewModelCollection.VmList
-                LinkedJA = ContactLedgerViewModelCollection.VmList.ToList
-            End SyncLock
-            Return LinkedJA.Any(Function(x) x.Status = CommonEngineeringEnums.TransStatusCodeEnum.JournalAuditRejected)
-        End Get
     End Property
     Public Property ShowRejected As Boolean
         Get
@@ -366,7 +347,7 @@ Partial Public Class DLInvoiceViewModel
 
 #Region "Functions"
     Public Overrides Async Function EnsureLedgerItemLoadedAsync() As Task(Of ServerReplyContext)
-        Return Await MyBase.EnsureLedgerItemLoadedAsync
+        Return Await LoadItemIfRequiredAsync()
     End Function
     Public Overrides Sub ViewModeChanged()
         ' The view mode is passed to the payment schedule collection before the base handling
@@ -414,73 +395,39 @@ Partial Public Class DLInvoiceViewModel
             Case "InvoiceType_TermlyInvoice"
                 Return If(ParentCollection.AvailableServiceTypeLK.Any(Function(x) x.InvoiceFrequency = "T"), TortenixCoreEnums.CheckVisibilityEnum.Visible, TortenixCoreEnums.CheckVisibilityEnum.Collapsed)
             Case "InvoiceType_AuditionInvoice"
-                Return If(ParentCollection.AvailableServiceTypeLK.Any(Function(x) x.ServiceTypeCategory = ServiceTypeCatEnum.AuditionInvoice), TortenixCoreEnums.CheckVisibilityEnum.Visible, TortenixCoreEnums.CheckVisibilityEnum.Collapsed)
+                Return If(ParentCollection.AvailableServiceTypeLK.Any(Function(x) x.ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Auditions), TortenixCoreEnums.CheckVisibilityEnum.Visible, TortenixCoreEnums.CheckVisibilityEnum.Collapsed)
             Case "InvoiceType_EventInvoice"
-                Return If(ParentCollection.AvailableServiceTypeLK.Any(Function(x) x.ServiceTypeCategory = ServiceTypeCatEnum.EventInvoice), TortenixCoreEnums.CheckVisibilityEnum.Visible, TortenixCoreEnums.CheckVisibilityEnum.Collapsed)
+                Return If(ParentCollection.AvailableServiceTypeLK.Any(Function(x) x.ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Events), TortenixCoreEnums.CheckVisibilityEnum.Visible, TortenixCoreEnums.CheckVisibilityEnum.Collapsed)
             Case "InvoiceType_StudyInvoice"
-                Return If(ParentCollection.AvailableServiceTypeLK.Any(Function(x) x.ServiceTypeCategory = ServiceTypeCatEnum.StudyInvoice), TortenixCoreEnums.CheckVisibilityEnum.Visible, TortenixCoreEnums.CheckVisibilityEnum.Collapsed)
+                Return If(ParentCollection.AvailableServiceTypeLK.Any(Function(x) x.ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Study), TortenixCoreEnums.CheckVisibilityEnum.Visible, TortenixCoreEnums.CheckVisibilityEnum.Collapsed)
             Case "InvoiceType_ExamSessionInvoice"
-                Return If(ParentCollection.AvailableServiceTypeLK.Any(Function(x) x.ServiceTypeCategory = ServiceTypeCatEnum.ExamSessionInvoice), TortenixCoreEnums.CheckVisibilityEnum.Visible, TortenixCoreEnums.CheckVisibilityEnum.Collapsed)
+                Return If(ParentCollection.AvailableServiceTypeLK.Any(Function(x) x.ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.ExamsSessions), TortenixCoreEnums.CheckVisibilityEnum.Visible, TortenixCoreEnums.CheckVisibilityEnum.Collapsed)
             Case Else
                 ' Any property not listed here is left to the base rules.
                 Return MyBase.UserCodeCheckVisibility(PropertyName)
         End Select
-    End Function
-    Public Overrides Function FilterLookup(Of T As ILKBaseViewModel)(LKName As String, LKList As List(Of T)) As List(Of T)
-        Select Case LKName
-            Case "AcademicYearTerm"
-                ' Only terms in effect on DataProxyBulkQuery.LookupToday are offered. Each
-                ' item must be an ILKAcademicYearTermViewModel or the cast fails.
-                Return LKList.Where(Function(a) CType(a, ILKAcademicYearTermViewModel).IsEffective(DataProxyBulkQuery.LookupToday)).ToList
-            Case Else
-                Return MyBase.FilterLookup(LKName, LKList)
-        End Select
-    End Function
-    Protected Friend Async Function EnsureDebtorLoadedAsync() As Task
-        ' The debtor is fetched once, keyed by the parent ledger's Debtor, and reused
-        ' afterwards.
-        If CurrentDebtor Is Nothing Then
-            Dim d As DLDebtors.DLDebtorsModel = Await GetRecord(Of DLDebtors.DLDebtorsModel)(New DLDebtors.DLDebtorsModel With {.Debtor = ParentInvoiceLedger.Debtor})
-            Dim svm As IContactViewModel = CType(ViewModelCreator.GetNewInstance(Of DlDebtorsViewModel), IContactViewModel)
-            svm.Model = d
-            CurrentDebtor = svm
-        End If
-    End Function
-    Public Async Function ToggleInvoiceStatusAsync() As Task
-        ' Nothing is saved unless ToggleStatus returns True.
-        If CurrentInvoice.ToggleStatus Then
-            Dim response = Await CurrentInvoice.SaveRecordAsync
-            ' The summary values and Transitioned are only refreshed after a successful save.
-            If response.Success Then
-                RefreshInvoiceSummaryValues()
-                RaisePropertyChanged("Transitioned")
-            End If
-        End If
     End Function
     Public Async Function EnsureAssociatedTransactionsLoadedAsync() As Task
         If Not AssociatedTransactionsLoaded Then
             Await LoadAssociatedTransactionsAsync()
         End If
     End Function
+    Protected Friend Async Function EnsureDebtorLoadedAsync() As Task
+        Await EnsureDebtor_DebtorLKLoadedAsync()
+    End Function
     Private Async Function LoadAssociatedTransactionsAsync() As Task
-        ' Receipts and adjustments are matched on InvoiceId, and refunds and event bookings on
-        ' AssociatedTransactionId. All four go into the same collection between RegisterWork
-        ' and UnRegisterWork.
-        ContactLedgerViewModelCollection.RegisterWork(True)
-        Await FillComboChildListAsync(ContactLedgerViewModelCollection, "InvoiceId", 44, "DlReceiptModel")
-        Await FillComboChildListAsync(ContactLedgerViewModelCollection, "InvoiceId", 44, "DlAdjustmentModel")
-        Await FillComboChildListAsync(ContactLedgerViewModelCollection, "AssociatedTransactionId", 44, "DlRefundModel")
-        Await FillComboChildListAsync(ContactLedgerViewModelCollection, "AssociatedTransactionId", 47, "DlEventBookingModel")
-        ContactLedgerViewModelCollection.UnRegisterWork()
-        ' The flag is set only after all four loads, so Payments does not switch to summing a
-        ' partly filled list.
-        AssociatedTransactionsLoaded = True
+        ' Receipts, adjustments and refunds allocated to this invoice go into the related
+        ' transaction collection. The flag is set only after a successful load, so Payments
+        ' does not switch to summing a partly filled list.
+        Dim reply = Await ContactLedgerViewModelCollection.LoadLookupAssociatedTransactionsAsync(Debtor, TransID)
+        If reply.Success Then AssociatedTransactionsLoaded = True
     End Function
     Public Async Function LoadChildInvoiceLinesAsync() As Task(Of ServerReplyContext)
-        Return Await FillComboChildListAsync(DLInvoiceLineViewModelCollection, "InvoiceId", 44, "DlInvoiceLineModel")
+        Return Await DLInvoiceLineViewModelCollection.GetLookupItemsFromInvoiceTransIDAsync(TransID)
     End Function
     Public Async Function LoadPaymentScheduleAsync() As Task(Of ServerReplyContext)
-        Return Await FillComboChildListAsync(PaymentScheduleViewModelCollection, "InvoiceId", 44, "DlPaymentScheduleModel")
+        If PaymentSchedule.HasValue = False Then Return New ServerReplyContext
+        Return Await PaymentScheduleViewModelCollection.GetLookupItemAsync(PaymentSchedule.Value)
     End Function
     Public ReadOnly Property PaymentScheduleViewModel As PaymentScheduleViewModel
         Get
@@ -490,20 +437,18 @@ Partial Public Class DLInvoiceViewModel
             Return PaymentScheduleViewModelCollection.VmList.Where(Function(x) x.PaymentSchedule = PaymentSchedule).FirstOrDefault
         End Get
     End Property
-    Public Async Function LoadPaymentScheduleLinesAsync() As Task(Of ServerReplyContext)
-        ' The matching schedule must already be loaded by LoadPaymentScheduleAsync, because
-        ' its line collection is read here.
-        Return Await FillComboChildListAsync(PaymentScheduleViewModel.PaymentScheduleLineViewModelCollection, "PaymentSchedule", 46, "DlPaymentScheduleLineModel")
-    End Function
-    Public Async Function LoadCardTransactionsAsync() As Task(Of ServerReplyContext)
-        ' The receipt transaction type is passed as the type argument, and rows are matched on
-        ' ReceiptId.
-        Return Await FillComboChildListAsync(CardTransactionsViewModelCollection, "ReceiptId", DLReceiptViewModel.DLTransType, "DLCardTransactionModel")
-    End Function
     ''' <summary>
     ''' This raises change notifications for every summary value that depends on the invoice
     ''' value, payments or refund state.
     ''' </summary>
+    Public Async Function LoadPaymentScheduleLinesAsync() As Task(Of ServerReplyContext)
+        ' The matching schedule must already be loaded by LoadPaymentScheduleAsync, because
+        ' its line collection is read here.
+        Return Await PaymentScheduleViewModel.LoadPaymentScheduleLinesAsync()
+    End Function
+    Public Async Function LoadCardTransactionsAsync() As Task(Of ServerReplyContext)
+        Return Await LoadCardTransactionSchedulesAsync()
+    End Function
     Public Sub RefreshInvoiceSummaryValues()
         RaisePropertyChanged("TransValue_Formatted")
         RaisePropertyChanged("Payments_Formatted")

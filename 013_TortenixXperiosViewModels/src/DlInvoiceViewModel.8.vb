@@ -837,12 +837,10 @@ Partial Public Class DLInvoiceViewModel
 
     Public ReadOnly Property RelatedTransactions As IEnumerable(Of IContactLedgerViewModel)
         Get
-            ' Returns a lazy query, so each enumeration reads VmList again and picks up lines
-            ' added or removed since. It keeps every line sharing this line's TransactionNo,
-            ' sorted by TxnDate and then by LineNo. For example, three lines dated the same
-            ' day with LineNo 3, 1, 2 come out as 1, 2, 3.
-            Dim vmList = ContactLedgerViewModelCollection.VmList.Where(Function(a) a.ContactLedger.TransactionNo = ContactLedger.TransactionNo).OrderBy(Function(a) a.ContactLedger.TxnDate).ThenBy(Function(b) b.ContactLedger.LineNo)
-            Return vmList
+            ' Returns a lazy query over the related transaction list: entries of this invoice,
+            ' its own TransID or allocated to it through InvoiceTransID, that are not deleted.
+            ' Rejected entries (status R) show only when ShowRejected is set.
+            Return ContactLedgerViewModelCollection.VmList.Where(Function(x) (x.TransID = TransID OrElse x.InvoiceTransID = TransID) AndAlso (x.ItemModelBase Is Nothing OrElse x.ItemModelBase.IsDeleted = False) AndAlso (x.Status <> "R" OrElse ShowRejected))
         End Get
     End Property
 

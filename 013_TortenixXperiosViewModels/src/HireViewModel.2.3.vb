@@ -48,7 +48,7 @@ Partial Public Class HireViewModel
       ' Order matters: the bound model wins. Only without one is the value read by name from
       ' LKHireViewModel. With neither, the result is Nothing, which is a null Guid here.
       If ItemModel IsNot Nothing Then Return ItemModel.Bursary1
-      Dim xx As HireViewModel = Me.LKHireViewModel
+      Dim xx As LKHireViewModel = Me.LKHireViewModel
       If xx IsNot Nothing Then Return xx.GetValue(Of System.Nullable(Of Guid))("Bursary1")
       Return Nothing
     End Get
@@ -158,7 +158,7 @@ Partial Public Class HireViewModel
     Get
       If Bootstrapper.IsDesignMode Then Return 1
       If ItemModel IsNot Nothing Then Return ItemModel.Bursary1Amt
-      Dim xx As HireViewModel = Me.LKHireViewModel
+      Dim xx As LKHireViewModel = Me.LKHireViewModel
       If xx IsNot Nothing Then Return xx.GetValue(Of Decimal)("Bursary1Amt")
       ' Nothing converts to 0 for Decimal, so with no model and no lookup the amount reads as
       ' zero.
@@ -221,7 +221,7 @@ Partial Public Class HireViewModel
     Get
       If Bootstrapper.IsDesignMode Then Return New Guid("00000000-0000-0000-0000-000000000000")
       If ItemModel IsNot Nothing Then Return ItemModel.Bursary2
-      Dim xx As HireViewModel = Me.LKHireViewModel
+      Dim xx As LKHireViewModel = Me.LKHireViewModel
       If xx IsNot Nothing Then Return xx.GetValue(Of System.Nullable(Of Guid))("Bursary2")
       Return Nothing
     End Get
@@ -314,7 +314,7 @@ Partial Public Class HireViewModel
     Get
       If Bootstrapper.IsDesignMode Then Return 1
       If ItemModel IsNot Nothing Then Return ItemModel.Bursary2Amt
-      Dim xx As HireViewModel = Me.LKHireViewModel
+      Dim xx As LKHireViewModel = Me.LKHireViewModel
       If xx IsNot Nothing Then Return xx.GetValue(Of Decimal)("Bursary2Amt")
       Return Nothing
     End Get
@@ -372,7 +372,7 @@ Partial Public Class HireViewModel
     Get
       If Bootstrapper.IsDesignMode Then Return New Guid("00000000-0000-0000-0000-000000000000")
       If ItemModel IsNot Nothing Then Return ItemModel.Debtor
-      Dim xx As HireViewModel = Me.LKHireViewModel
+      Dim xx As LKHireViewModel = Me.LKHireViewModel
       If xx IsNot Nothing Then Return xx.GetValue(Of System.Nullable(Of Guid))("Debtor")
       Return Nothing
     End Get
@@ -454,7 +454,7 @@ Partial Public Class HireViewModel
     Get
       If Bootstrapper.IsDesignMode Then Return 1
       If ItemModel IsNot Nothing Then Return ItemModel.DeliveryAmt
-      Dim xx As HireViewModel = Me.LKHireViewModel
+      Dim xx As LKHireViewModel = Me.LKHireViewModel
       If xx IsNot Nothing Then Return xx.GetValue(Of Decimal)("DeliveryAmt")
       Return Nothing
     End Get

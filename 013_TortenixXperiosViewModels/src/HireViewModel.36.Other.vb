@@ -158,4 +158,14 @@ Partial Public Class HireViewModel
     End Function
 
 
+
+    ''' <summary>
+    ''' The reply from the service type behaviour is passed back unchanged, whether it was cancelled
+    ''' or not.
+    ''' </summary>
+    Protected Friend Overrides Async Function CalculateValuesAsync(AcademicYearTerm As Guid?) As Task(Of ServerObjectReplyContext(Of CalculationOutput))
+        Dim calculate As ServerObjectReplyContext(Of CalculationOutput) = Await Me.ServiceTypeCustomBehaviour.CalculateValuesAsync(AcademicYearTerm)
+        If calculate.Cancel Then Return calculate
+        Return calculate
+    End Function
 End Class

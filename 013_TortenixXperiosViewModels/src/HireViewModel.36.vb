@@ -193,7 +193,7 @@ Partial Public Class HireViewModel
 #End Region
 
 #Region "Overridable Overrides - Class Level Custom Behaviours"
-    Public Overrides ReadOnly Property DepositDate As Date?
+    Public Overrides Property DepositDate As Date?
         Get
             ' Design-time placeholder so the designer shows a date without loaded data.
             If IsDesignMode = True Then
@@ -201,6 +201,9 @@ Partial Public Class HireViewModel
             End If
             Return Me.LKHireViewModel?.DepositDate
         End Get
+        Set(value As Date?)
+            MyBase.DepositDate = value
+        End Set
     End Property
     Public Overrides ReadOnly Property DepositDate_Label As String
         Get
@@ -298,6 +301,24 @@ Partial Public Class HireViewModel
         End Select
     End Function
 
+    ' Only non-archived hire rates (type "H") are offered.
+    Private Function FilterActivityRate(x As ILKBaseViewModel) As Boolean
+        Return Not x.Archive AndAlso DirectCast(x, ILKActivityRateViewModel).ActivityRateType = "H"
+    End Function
+
+    ' Only non-archived service types of a resource hire category are offered.
+    Private Function FilterServiceType(x As ILKBaseViewModel) As Boolean
+        Return Not x.Archive AndAlso ServiceTypeModel.IsResourceHireServiceType(CType(DirectCast(x, ILKServiceTypeViewModel).ServiceTypeCategory, ServiceTypeModel.ServiceTypeCategoryEnum))
+    End Function
+
+    Private Function FilterResourceType(x As ILKBaseViewModel) As Boolean
+        Return Not x.Archive
+    End Function
+
+    Private Function FilterRemission(x As ILKBaseViewModel) As Boolean
+        Return Not x.Archive
+    End Function
+
 #End Region
 
 #Region "Core Settings"
@@ -388,14 +409,9 @@ Partial Public Class HireViewModel
 
     End Function
 
-    ''' <summary>
-    ''' The reply from the service type behaviour is passed back unchanged, whether it was cancelled
-    ''' or not.
-    ''' </summary>
     Protected Friend Overrides Async Function CalculateValuesAsync(AcademicYearTerm As Guid?) As Task(Of ServerObjectReplyContext(Of CalculationOutput))
-        Dim calculate As ServerObjectReplyContext(Of CalculationOutput) = Await Me.ServiceTypeCustomBehaviour.CalculateValuesAsync(AcademicYearTerm)
-        If calculate.Cancel Then Return calculate
-        Return calculate
+        Dim ServerReply As New ServerObjectReplyContext(Of CalculationOutput)
+        Return ServerReply
     End Function
 
     Public Async Function DefineEditStartDateAsync() As Task(Of ServerReplyContext)

@@ -337,11 +337,11 @@ Partial Public Class HireViewModel
 
     Public Overrides Property EditActivity() As Boolean
         Get
-            Return m_EditActivity
+            Return MyBase.EditActivity
         End Get
         Set
-            If MyBase.ChangePropertyValue(Of Boolean)(Me.m_EditActivity, Value) Then
-                Me.RaisePropertyChanged(NameOf(Me.EditActivity))
+            If MyBase.EditActivity <> Value Then
+                MyBase.EditActivity = Value
                 ' Assumes a parent collection with a parent view model whenever the value
                 ' actually changes.
                 Me.ParentCollection.ParentUpdateableViewModel.RefreshToolBar(False)

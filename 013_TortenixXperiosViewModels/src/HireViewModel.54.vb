@@ -78,7 +78,7 @@ Partial Public Class HireViewModel
         ' as an offer.
         Dim EditOrAddMode As Boolean = (ParentCollection.PupilActivityViewMode = IPupilActivityViewModelCollection.PupilActivityViewModeEnum.EditDetail) OrElse
                                        (ParentCollection.PupilActivityViewMode = IPupilActivityViewModelCollection.PupilActivityViewModeEnum.AddPupil) OrElse
-                                       (DisplayMode = DisplayModeEnum.OfferMode)
+                                       (DisplayMode = IPupilActivityViewModel.DisplayModeEnum.OfferMode)
         Select Case PropertyName
             Case NameOf(ResourceType)
                 Return If(EditOrAddMode, TortenixCoreEnums.CheckVisibilityEnum.Check, TortenixCoreEnums.CheckVisibilityEnum.Ignore)

@@ -24,7 +24,7 @@ Partial Public Class HireViewModelCollection
         ' A dependency collection skips its own lookups, and LookupsLoaded then keeps its previous
         ' value.
         If Me.IsDependancyViewModel = False Then
-            Me.LookupsLoaded = Await DirectCast(Me, HireViewModelCollectionBase).LoadLookupsAsync()
+            Me.LookupsLoaded = Await LoadLookupsAsync()
         End If
 
         Return Returner
@@ -41,7 +41,7 @@ Partial Public Class HireViewModelCollection
         Await Me.LoadListAsync(Returner, ClearList)
 
         If Me.IsDependancyViewModel = False Then
-            Me.LookupsLoaded = Await DirectCast(Me, HireViewModelCollectionBase).LoadLookupsAsync()
+            Me.LookupsLoaded = Await LoadLookupsAsync()
         End If
 
         Return Returner
@@ -58,7 +58,7 @@ Partial Public Class HireViewModelCollection
         Await Me.LoadListAsync(Returner, ClearList)
 
         If Me.IsDependancyViewModel = False Then
-            Me.LookupsLoaded = Await DirectCast(Me, HireViewModelCollectionBase).LoadLookupsAsync()
+            Me.LookupsLoaded = Await LoadLookupsAsync()
         End If
 
         Return Returner
@@ -72,7 +72,7 @@ Partial Public Class HireViewModelCollection
         Await Me.LoadListAsync(Returner, ClearList)
 
         If Me.IsDependancyViewModel = False Then
-            Me.LookupsLoaded = Await DirectCast(Me, HireViewModelCollectionBase).LoadLookupsAsync()
+            Me.LookupsLoaded = Await LoadLookupsAsync()
         End If
 
         Return Returner
@@ -86,7 +86,7 @@ Partial Public Class HireViewModelCollection
         Await Me.LoadListAsync(Returner, ClearList)
 
         If Me.IsDependancyViewModel = False Then
-            Me.LookupsLoaded = Await DirectCast(Me, HireViewModelCollectionBase).LoadLookupsAsync()
+            Me.LookupsLoaded = Await LoadLookupsAsync()
         End If
 
         Return Returner

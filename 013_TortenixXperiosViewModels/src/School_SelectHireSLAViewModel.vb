@@ -83,9 +83,9 @@ Public Class School_SelectHireSLAViewModelCollection
     ''' <summary>
     ''' Gets the Hire SLAs of a School from the Server and loads them into the Collection.
     ''' </summary>
-    Public Async Function GetItemsAsync(SchoolID As Guid) As Task(Of ServerModelListReplyContext(Of School_SelectHireSLAModel))
+    Public Async Function GetItemsAsync(SchoolID As Guid, AcademicYear As Guid, FinancialYear As Integer) As Task(Of ServerModelListReplyContext(Of School_SelectHireSLAModel))
 
-        Dim ServerModelListReply As ServerModelListReplyContext(Of School_SelectHireSLAModel) = Await New SchoolProxy(UseMaster, False).SelectHireSLAAsync(SchoolID)
+        Dim ServerModelListReply As ServerModelListReplyContext(Of School_SelectHireSLAModel) = Await New SchoolProxy(UseMaster, False).SelectHireSLAAsync(SchoolID, AcademicYear, FinancialYear)
 
         ' The reply is also returned, so the caller can check Success after the list has been
         ' loaded or left unchanged.
@@ -354,11 +354,7 @@ Public Class School_SelectHireSLAViewModel
             End If
 
             If Me.ItemModel IsNot Nothing Then
-                If ItemModel.Quantity Is Nothing Then
-                    Return Nothing
-                Else
-                    Return ItemModel.Quantity
-                End If
+                Return ItemModel.Quantity
             Else
                 Return Nothing
             End If

@@ -626,11 +626,7 @@ Public Class School_SelectSLAViewModel
             ' amount.
             If Bootstrapper.IsDesignMode = True Then Return New Decimal?(1)
             If ItemModel Is Nothing = False Then
-                If ItemModel.Cost Is Nothing = True Then
-                    Return Nothing
-                Else
-                    Return ItemModel.Cost
-                End If
+                Return ItemModel.Cost
             Else
                 Return Nothing
             End If
@@ -1013,11 +1009,7 @@ Public Class School_SelectSLAViewModel
             ' Design mode shows one session so that the designer has a non-empty value.
             If Bootstrapper.IsDesignMode = True Then Return New Integer?(1)
             If ItemModel Is Nothing = False Then
-                If ItemModel.NoOfSessions Is Nothing = True Then
-                    Return Nothing
-                Else
-                    Return ItemModel.NoOfSessions
-                End If
+                Return ItemModel.NoOfSessions
             Else
                 Return Nothing
             End If

@@ -298,9 +298,11 @@ Public Class School_SelectSLAViewModelCollection
 
   Public Async Function GetItemsAsync(ByVal SchoolID As Guid,
                                         ByVal AcademicYear As Guid,
-                                        ByVal FinancialYear As Integer) As Task(Of ServerModelListReplyContext(Of School_SelectSLAModel))
+                                        ByVal FinancialYear As Integer,
+                                        ByVal ServiceType As Guid,
+                                        ByVal Status As String) As Task(Of ServerModelListReplyContext(Of School_SelectSLAModel))
 
-    Dim ServerReply As ServerModelListReplyContext(Of School_SelectSLAModel) = Await New SchoolProxy(UseMaster, False).SelectSLAAsync(SchoolID, AcademicYear, FinancialYear)
+    Dim ServerReply As ServerModelListReplyContext(Of School_SelectSLAModel) = Await New SchoolProxy(UseMaster, False).SelectSLAAsync(SchoolID, AcademicYear, FinancialYear, ServiceType, Status)
     ' The reply is returned even when Success is false, so callers must check it.
     Await LoadListAsync(ServerReply)
 

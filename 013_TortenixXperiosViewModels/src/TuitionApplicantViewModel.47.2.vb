@@ -61,94 +61,26 @@ Partial Public Class TuitionApplicantViewModel
 #Region "Accessor method"
 
     ''' <summary>
-    ''' Reading this property never waits for the database. It returns whatever is in the field
-    ''' right now, so the first read after TransferedFrom changes gives Nothing or the previous
-    ''' application. Code that needs the loaded value should await
-    ''' EnsureTransferedFrom_TuitionApplicantLKLoadedAsync before reading.
+    ''' The application this one was transferred from. Reading it never waits: a missing or stale
+    ''' lookup starts EnsureTransferedFrom_TuitionApplicantLKLoadedAsync and returns what is cached.
     ''' </summary>
     Public Property TransferedFrom_TuitionApplicantLK() As LKTuitionApplicantViewModel
         Get
             If TransferedFrom IsNot Nothing Then
                 If m_TransferedFrom_TuitionApplicantLK Is Nothing OrElse m_TransferedFrom_TuitionApplicantLK.ID <> TransferedFrom Then
-                    ' The background load is started and not awaited, so the Return below runs
-                    ' before it finishes. Each read while the field is missing or holds a
-                    ' different ID schedules another load, so several reads in a row can run
-                    ' several loads at once. This body repeats
-                    ' EnsureTransferedFrom_TuitionApplicantLKLoadedAsync step for step and
-                    ' must be kept in step with it.
-                    Task.Run(Async Function()
-                                 ' TransferedFrom and the field are checked again because they
-                                 ' may have changed between scheduling the task and the task
-                                 ' running.
-                                 If TransferedFrom IsNot Nothing Then
-                                     If m_TransferedFrom_TuitionApplicantLK Is Nothing OrElse m_TransferedFrom_TuitionApplicantLK.ID <> TransferedFrom.Value Then
-
-                                         Dim tableViewModel As TuitionApplicantViewModel = ParentCollection?.ParentCollection
-                                         If tableViewModel IsNot Nothing Then
-                                             Dim LKCacheCol As TablesLKCacheCollection = tableViewModel._TransferedFrom_TuitionApplicantLKTableLKCache
-
-                                             m_TransferedFrom_TuitionApplicantLK = LKCacheCol.GetCache(TransferedFrom)
-
-                                             If m_TransferedFrom_TuitionApplicantLK Is Nothing Then
-                                                 Dim mySelectStatement As New SelectStatement("vwTuitionApplicant", False, "")
-                                                 With mySelectStatement
-                                                     .AddSingleCriteria("ID", OperandConstants.Equals, TransferedFrom)
-                                                     mySelectStatement.AddColumn("ID")
-                                                     mySelectStatement.AddColumn("ApplicationType")
-                                                     mySelectStatement.AddColumn("DisplayName")
-                                                     mySelectStatement.AddColumn("PupilID")
-                                                     mySelectStatement.AddColumn("Booker")
-                                                     mySelectStatement.AddColumn("ServiceType")
-                                                     mySelectStatement.AddColumn("VenueContactID")
-                                                     mySelectStatement.AddColumn("Debtor")
-                                                     mySelectStatement.AddColumn("ActivityPlan")
-                                                     mySelectStatement.AddColumn("ApplicationDateTime")
-                                                     mySelectStatement.AddColumn("ApplicationRef")
-                                                     mySelectStatement.AddColumn("Status")
-
-                                                     Dim oTable As Tortenix.Core.DataProxy.Table = Await _TortenixContext.RunSelectStatementReturnTableAsync(mySelectStatement)
-                                                     If oTable IsNot Nothing AndAlso oTable.Count = 1 Then
-                                                         Dim dr As TablesLK.DataRow = CType(oTable.Rows(0), TablesLK.DataRow)
-
-                                                         m_TransferedFrom_TuitionApplicantLK = New LKTuitionApplicantViewModel(Nothing, dr, _TortenixContext, UserSecurityGroups, tableViewModel._TransferedFrom_TuitionApplicantLKTableLKCache)
-                                                         m_TransferedFrom_TuitionApplicantLK.LoadFromRow(dr)
-                                                         tableViewModel._TransferedFrom_TuitionApplicantLKTableLKCache.AddCache(m_TransferedFrom_TuitionApplicantLK)
-                                                     End If
-
-                                                 End With
-                                             Else
-                                                 m_TransferedFrom_TuitionApplicantLK.Load()
-                                             End If
-
-
-                                         End If
-                                     End If
-                                 Else
-                                     ' Clears the field if TransferedFrom became Nothing
-                                     ' before the task ran.
-                                     m_TransferedFrom_TuitionApplicantLK = Nothing
-                                 End If
-                             End Function)
+                    Task.Run(Async Function() Await EnsureTransferedFrom_TuitionApplicantLKLoadedAsync())
                 End If
-
             Else
-                ' With no TransferedFrom, any stale lookup is dropped so the dependent
-                ' properties return Nothing.
                 m_TransferedFrom_TuitionApplicantLK = Nothing
             End If
 
             Return m_TransferedFrom_TuitionApplicantLK
         End Get
         Set(value As LKTuitionApplicantViewModel)
-            ' Assigning Nothing clears only the cached lookup and leaves TransferedFrom
-            ' unchanged. Only an application with a different ID updates TransferedFrom and
-            ' sets a modified flag.
             m_TransferedFrom_TuitionApplicantLK = value
             If m_TransferedFrom_TuitionApplicantLK IsNot Nothing Then
                 If TransferedFrom Is Nothing OrElse TransferedFrom <> m_TransferedFrom_TuitionApplicantLK.ID Then
                     TransferedFrom = m_TransferedFrom_TuitionApplicantLK.ID
-                    ' A row attached to a collection marks the collection as modified rather
-                    ' than itself. A detached row marks itself.
                     If Me.Attached Then
                         Me.ParentCollection.Modified = True
                     Else
@@ -159,6 +91,7 @@ Partial Public Class TuitionApplicantViewModel
             End If
         End Set
     End Property
+
 
     Public ReadOnly Property TransferedFrom_DisplayName() As String
         Get

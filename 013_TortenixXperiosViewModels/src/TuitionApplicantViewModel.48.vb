@@ -10,29 +10,9 @@ Imports Tortenix.Xperios.Models
 Public Partial Class TuitionApplicantViewModel
 
 #Region "Visibility properties"
-    Public Overrides ReadOnly Property InvoiceFrequency_Visible As Boolean
-        Get
-            ' Icelantic service types never show invoice frequency, even when the service type
-            ' itself allows it.
-            Return ServiceType_InvoiceFrequency_Visible AndAlso
-                   ServiceTypeCategory <> ServiceTypeModel.ServiceTypeCategoryEnum.Icelantic
-        End Get
-    End Property
     Public ReadOnly Property PupilRecordState As String
         Get
             Return XperiosLanguage.GetLanguageString("PupilRecordState", "(This Pupil does not have a Record)")
-        End Get
-    End Property
-    Public ReadOnly Property ShowTransferToButton As Boolean
-        Get
-            Select Case ServiceTypeCategory
-                ' No transfer button is shown for nursery, club or retained fee service types.
-                ' Every other category shows it.
-                Case ServiceTypeModel.ServiceTypeCategoryEnum.Nursery, ServiceTypeModel.ServiceTypeCategoryEnum.Club, ServiceTypeModel.ServiceTypeCategoryEnum.RetainedFee
-                    Return False
-                Case Else
-                    Return True
-            End Select
         End Get
     End Property
 #End Region
@@ -157,7 +137,7 @@ Public Partial Class TuitionApplicantViewModel
                 If (m_TransferedToTuitionApplicantViewModel Is Nothing) Then
                     ' The transfer target is only looked for outside the debtor and pupil
                     ' filters. Under those filters a miss leaves the property as Nothing.
-                    If ParentCollection.FilterBy <> ViewModelCollectionBase.FilterByEnum.FilterByDebtor AndAlso ParentCollection.FilterBy <> ViewModelCollectionBase.FilterByEnum.FilterByPupil Then
+                    If ParentCollection.FilterBy <> PupilActivityViewModelCollection.FilterByEnum.FilterByDebtor AndAlso ParentCollection.FilterBy <> PupilActivityViewModelCollection.FilterByEnum.FilterByPupil Then
                         'Load it async
                         System.Threading.Tasks.Task.Run(Async Function() As Task
                                                         End Function)
@@ -483,14 +463,14 @@ Public Partial Class TuitionApplicantViewModel
     End Function
 
     Public Overrides Async Function EnsurePupilActivityItemLoadedAsync() As Task(Of ServerReplyContext)
-        Return Await MyBase.EnsurePupilActivityItemLoadedAsync()
+        Return Await EnsureItemLoadedAsync()
 
     End Function
 
     Public Overrides Async Function BeforeUpdateProcessUserCodeAsync() As Task(Of ServerReplyContext)
 
         ' No extra checks run before update for tuition applicants, so this always succeeds.
-        Dim srpRetVal = ServerReplyContext.Successful
+        Dim srpRetVal = New ServerReplyContext
 
         Return srpRetVal
 

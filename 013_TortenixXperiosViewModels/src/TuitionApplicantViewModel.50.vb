@@ -53,7 +53,7 @@ Public Partial Class TuitionApplicantViewModel
     ''' <summary>
     ''' Shared sub containing the code to initialise the Hire Collection
     ''' </summary>
-    Private Async Function InitialiseHireCollectionAsync() As Task
+    Friend Async Function InitialiseHireCollectionAsync() As Task
         ' Each lookup list is awaited in turn before the parent collection is linked and the
         ' change is raised.
         Try

@@ -436,6 +436,7 @@ Partial Public Class TuitionApplicantViewModel
 
 
     Private m_TransferedFromTuitionApplicantViewModel As TuitionApplicantViewModel
+    Private LookedForTransferedFrom As Boolean
 
     Public ReadOnly Property TransferedFromTuitionApplicantViewModel As TuitionApplicantViewModel
         Get
@@ -455,8 +456,8 @@ Partial Public Class TuitionApplicantViewModel
                 ' for a Nothing result.
                 If m_TransferedFromTuitionApplicantViewModel Is Nothing AndAlso
                    Not ParentCollection.ActivityPlanViewModelCollection Is Nothing Then
-                    If Not (ParentCollection.FilterBy = FilterByEnum.FilterByDebtor OrElse
-                            ParentCollection.FilterBy = FilterByEnum.FilterByPupil) Then
+                    If Not (ParentCollection.FilterBy = PupilActivityViewModelCollection.FilterByEnum.FilterByDebtor OrElse
+                            ParentCollection.FilterBy = PupilActivityViewModelCollection.FilterByEnum.FilterByPupil) Then
 
                         Task.Run(Async Function()
                                  End Function)

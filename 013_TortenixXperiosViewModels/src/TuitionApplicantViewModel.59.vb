@@ -7,10 +7,10 @@ Imports Tortenix.Xperios.Shared.ViewModels
 Partial Public Class TuitionApplicantViewModel
 
 
-    Public Overrides Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
+    Public Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
         If Me.ItemModel Is Nothing Then
             ' Details not loaded
-            Dim pSRC As ServerReplyContext = Await MyBase.EnsureItemLoadedAsync()
+            Dim pSRC As ServerReplyContext = Await Me.GetItemAsync()
             If pSRC.Success Then
                 ' The parent's lookups are loaded only on the first successful load of the
                 ' details.
@@ -45,64 +45,5 @@ Partial Public Class TuitionApplicantViewModel
         Return retSRC
     End Function
 
-    Public Async Function CalculateTuitionFeeAsync() As Task(Of ServerReplyContext)
-
-        Dim retSRC As New ServerReplyContext
-
-        If Not ActivityRate.HasValue Then
-            Return retSRC
-        End If
-
-        ' Wait for any calculation in progress
-        Do While IsCalculating
-            Await Task.Delay(500)
-        Loop
-
-        IsCalculating = True
-
-        If HireViewModel IsNot Nothing Then
-            ' With an empty date the inequality is not True, so the HasValue test lets an
-            ' empty hire date take the tuition start date.
-            If HireViewModel.StartDate <> StartDate Or Not HireViewModel.StartDate.HasValue Then
-                HireViewModel.StartDate = StartDate
-            End If
-        End If
-
-        Using pProxy As New TuitionApplicantProxy
-            ' The linked hire is priced only when it has a rate and CalculateAnyAssociatedHire
-            ' is set; otherwise Nothing is sent for the hire.
-            Dim pSRC As ServerObjectReplyContext(Of CalculationInfoModel) = If(HireViewModel IsNot Nothing AndAlso HireViewModel.ActivityRate.HasValue AndAlso CalculateAnyAssociatedHire,
-                Await pProxy.CalculateTuitionFeeAsync(ItemModel, HireViewModel.ItemModel, CInt(XperiosViewModel.CurrentCustomer.PaymentProvider.ToString()), CalculationAcademicYearTerm, True),
-                Await pProxy.CalculateTuitionFeeAsync(ItemModel, Nothing, XperiosViewModel.CurrentCustomer.PaymentProvider, CalculationAcademicYearTerm, True))
-
-            If Not pSRC.Success Then
-                IsCalculating = False
-                Return pSRC.ToServerReplyContext()
-            End If
-
-            CalculationInfoModel = pSRC.ReplyObject
-            ' For example, Narrative "Piano" with CalcDescription "Term 1" gives "Piano - Term
-            ' 1".
-            InvoiceNarrative = Narrative & " - " & CalculationInfoModel.CalcDescription
-            If HireViewModel IsNot Nothing Then
-                HireViewModel.InvoiceNarrative = HireViewModel.Narrative & " - " & CalculationInfoModel.LinkedHireCalcDesc
-            End If
-        End Using
-
-        ' Only reached on success, so a failed calculation leaves Modified and the displayed
-        ' totals unchanged.
-        Modified = True
-        RefreshFinancialDisplay()
-        HireViewModel?.RefreshFinancialDisplay()
-        ' The combined totals draw on both tuition and hire, so they are raised after both
-        ' displays refresh.
-        RaisePropertyChanged("CombinedNettValue_Formatted")
-        RaisePropertyChanged("CombinedVATValue_Formatted")
-        RaisePropertyChanged("CombinedGrossFee_Formatted")
-        RefreshToolBar(False)
-        IsCalculating = False
-
-        Return retSRC
-    End Function
 
 End Class

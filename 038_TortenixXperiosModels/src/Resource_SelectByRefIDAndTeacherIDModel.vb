@@ -42,5 +42,11 @@ Public Class Resource_SelectByRefIDAndTeacherIDModel
     <DataMember>
     Public property ResourceTypeDsc As String = Nothing
 
+    <DataMember>
+    Public property TuitionApplicant As Guid?
+
+    <DataMember>
+    Public property TuitionApplicantAssignedDate As Date?
+
 
 End Class

@@ -48,5 +48,26 @@ Public Class Resource_SelectBySchoolIDModel
     <DataMember>
     Public property ResourceTypeDsc As String = Nothing
 
+    <DataMember>
+    Public property ActivityDsc As String = Nothing
+
+    <DataMember>
+    Public property DebtorFirstName As String = Nothing
+
+    <DataMember>
+    Public property DebtorLastName As String = Nothing
+
+    <DataMember>
+    Public property PupilFirstName As String = Nothing
+
+    <DataMember>
+    Public property PupilLastName As String = Nothing
+
+    <DataMember>
+    Public property TuitionApplicant As Guid?
+
+    <DataMember>
+    Public property TuitionApplicantAssignedDate As Date?
+
 
 End Class

@@ -143,6 +143,28 @@ Public Class School_SelectHireSLAModel
         End Set
     End Property
 
+    Private _Fee As Decimal?
+    <DataMember>
+    Public Property Fee() As Decimal?
+        Get
+            Return _Fee
+        End Get
+        Set(ByVal value As Decimal?)
+            _Fee = value
+        End Set
+    End Property
+
+    Private _ResourceGroupDsc As String
+    <DataMember>
+    Public Property ResourceGroupDsc() As String
+        Get
+            Return _ResourceGroupDsc
+        End Get
+        Set(ByVal value As String)
+            _ResourceGroupDsc = value
+        End Set
+    End Property
+
     ''' <summary>
     ''' Each new record gets its own HireID, and rows read from storage overwrite it.
     ''' AcademicYearTermDsc starts as Nothing while SLALineDsc starts as "", so callers must handle

@@ -160,6 +160,94 @@ Public Class School_SelectSLAModel
         End Set
     End Property
 
+    Private _AcademicYearNo As Integer
+    <DataMember>
+    Public Property AcademicYearNo() As Integer
+        Get
+            Return _AcademicYearNo
+        End Get
+        Set(ByVal value As Integer)
+            _AcademicYearNo = value
+        End Set
+    End Property
+
+    Private _ActivityPlan As Guid
+    <DataMember>
+    Public Property ActivityPlan() As Guid
+        Get
+            Return _ActivityPlan
+        End Get
+        Set(ByVal value As Guid)
+            _ActivityPlan = value
+        End Set
+    End Property
+
+    Private _ActivityPlanDsc As String
+    <DataMember>
+    Public Property ActivityPlanDsc() As String
+        Get
+            Return _ActivityPlanDsc
+        End Get
+        Set(ByVal value As String)
+            _ActivityPlanDsc = value
+        End Set
+    End Property
+
+    Private _ActivityPlanYear As Guid
+    <DataMember>
+    Public Property ActivityPlanYear() As Guid
+        Get
+            Return _ActivityPlanYear
+        End Get
+        Set(ByVal value As Guid)
+            _ActivityPlanYear = value
+        End Set
+    End Property
+
+    Private _DiaryID As Guid
+    <DataMember>
+    Public Property DiaryID() As Guid
+        Get
+            Return _DiaryID
+        End Get
+        Set(ByVal value As Guid)
+            _DiaryID = value
+        End Set
+    End Property
+
+    Private _ShowSLAsByTerm As Boolean
+    <DataMember>
+    Public Property ShowSLAsByTerm() As Boolean
+        Get
+            Return _ShowSLAsByTerm
+        End Get
+        Set(ByVal value As Boolean)
+            _ShowSLAsByTerm = value
+        End Set
+    End Property
+
+    Private _Subject As String
+    <DataMember>
+    Public Property Subject() As String
+        Get
+            Return _Subject
+        End Get
+        Set(ByVal value As String)
+            _Subject = value
+        End Set
+    End Property
+
+    Private _TermNo As Byte?
+    <DataMember>
+    Public Property TermNo() As Byte?
+        Get
+            Return _TermNo
+        End Get
+        Set(ByVal value As Byte?)
+            _TermNo = value
+        End Set
+    End Property
+
     ''' <summary>
     ''' SLAEntityID gets a fresh Guid, so a new line has a distinct key until a stored value
     ''' overwrites it. TeacherNames starts as Nothing while the other strings start as "", so

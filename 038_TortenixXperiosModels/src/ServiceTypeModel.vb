@@ -142,6 +142,8 @@ Public Class ServiceTypeModel
         GroupService = GroupMembership
         GroupTutor = GroupMembership
         HireService = PupilResourceHire
+        ' The hire view model's name: hires here are pupils' instrument hires.
+        Hire = PupilResourceHire
         Tuitionfee = CentreDirectTuition
         StandardTuition = CentreDirectTuition
         HourlyTuition = Centre1to1Tuition

@@ -86,7 +86,7 @@ Partial Public Class AuditionApplicantViewModelCollection
 
         ' Takes every modified item that failed the sync condition above, so this also includes
         ' items just queued for deletion.
-        Dim updateModelList As List(Of AuditionApplicantModel) = Me.vmList.Where(Function(m) m.IsModified AndAlso (m.LKAuditionApplicantViewModel Is Nothing OrElse CBool(Not m.LKAuditionApplicantViewModel.ModifyProperties))).Select(Of AuditionApplicantModel)(Function(n) n.ItemModelBase).ToList
+        Dim updateModelList As List(Of AuditionApplicantModel) = Me.vmList.Cast(Of AuditionApplicantViewModel).Where(Function(m) m.IsModified AndAlso (m.LKAuditionApplicantViewModel Is Nothing OrElse CBool(Not m.LKAuditionApplicantViewModel.ModifyProperties))).Select(Of AuditionApplicantModel)(Function(n) n.ItemModelBase).ToList
         If updateModelList.Count > 0 Then
             mReply = Await svc.UpdateAuditionApplicantListAsync(updateModelList, False)
             If Not mReply.Success Then
@@ -95,7 +95,7 @@ Partial Public Class AuditionApplicantViewModelCollection
         End If
 
         ' we now need to update the LK details
-        For Each vm As AuditionApplicantViewModel In Me.vmList.Where(Function(m) m.LKAuditionApplicantViewModel IsNot Nothing)
+        For Each vm As AuditionApplicantViewModel In Me.vmList.Cast(Of AuditionApplicantViewModel).Where(Function(m) m.LKAuditionApplicantViewModel IsNot Nothing)
             ' Refreshes every item that has a lookup view model, not only modified ones. A failed
             ' lookup is skipped and does not change the returned reply.
             Dim lkReply As ServerLKModelReplyContext(Of LKAuditionApplicantModel) = Await svc.AuditionApplicantLookupItemAsync(vm.AuditionApplicant, False)

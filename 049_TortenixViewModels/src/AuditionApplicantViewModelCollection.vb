@@ -123,10 +123,10 @@ Partial Public Class AuditionApplicantViewModelCollection
 #Region " Sub Properties: Parent Driven"
     Public Sub IncrementUpdateStages()
         If Not (ParentRecordCardViewModel) Is Nothing Then
-            ' This adds a single stage to the parent however many items have pending stages.
-            ' Three items with MultiUpdateStages above zero still add exactly one. It does
-            ' nothing when there is no parent record card.
-            If (From RecordItem In Me.vmList Where RecordItem.MultiUpdateStages > 0).Count <> 0 Then
+            ' This adds a single stage to the parent however many items have pending changes.
+            ' Three changed items still add exactly one. It does nothing when there is no parent
+            ' record card.
+            If (From RecordItem In Me.vmList Where RecordItem.ItemModelBase IsNot Nothing AndAlso RecordItem.ItemModelBase.IsAddedOrModifiedOrDeleted).Count <> 0 Then
                 ParentRecordCardViewModel.UpdateStages += 1
             End If
         End If

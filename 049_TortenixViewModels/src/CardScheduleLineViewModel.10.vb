@@ -207,7 +207,7 @@ Partial Public Class CardScheduleLineViewModel
                 ' key. Every read made while the IDs still differ starts another retrieval.
                 ' Its result and any exception it raises are not seen by this getter.
                 System.Threading.Tasks.Task.Run(Async Function()
-                                                    Await CardTransaction3FailedEmail_ContactActivityItemLK_Retrieve(CardTransaction3FailedEmail)
+                                                    Await EnsureCardTransaction3FailedEmail_ContactActivityItemLKLoaded()
                                                 End Function)
             End If
             ' Callers must accept Nothing here. Every dependent CardTransaction3FailedEmail_
@@ -857,7 +857,7 @@ Partial Public Class CardScheduleLineViewModel
                 ' fire-and-forget, so this read may still return Nothing or an item for an
                 ' earlier key, and each read while the IDs differ starts another retrieval.
                 System.Threading.Tasks.Task.Run(Async Function()
-                                                    Await CardTransaction4FailedEmail_ContactActivityItemLK_Retrieve(CardTransaction4FailedEmail)
+                                                    Await EnsureCardTransaction4FailedEmail_ContactActivityItemLKLoaded()
                                                 End Function)
             End If
             ' Dependent CardTransaction4FailedEmail_ properties read through here and must

@@ -468,20 +468,7 @@ Partial Public Class CardScheduleLineViewModel
                     ' the cache as it stood before the load, and the fetched item appears only on
                     ' a later read once the task has written the field.
                     System.Threading.Tasks.Task.Run(async Function()
-                                                        Dim c = New Tortenix.Core.DataProxy.LKContactActivityItemDataProxy()
-                                                        ' The ID is captured in usedID before the task
-                                                        ' starts, so the task fetches the ID that was
-                                                        ' current when the getter ran, even if it changes
-                                                        ' meanwhile.
-                                                        Dim obj As Tortenix.Models.LKContactActivityItemModel = Await c.SelectOneAsync(usedID)
-                                                        ' A missing record clears the cache. The next read
-                                                        ' then sees Nothing and starts another load, because
-                                                        ' the ID still differs from the empty cache.
-                                                        If obj Is Nothing Then
-                                                            m_CardTransactionSuccessEmail_ContactActivityItemLK = Nothing
-                                                        Else
-                                                            m_CardTransactionSuccessEmail_ContactActivityItemLK = CType(obj.GetViewModel(), LKContactActivityItemViewModel)
-                                                        End If
+                                                        Await EnsureCardTransactionSuccessEmail_ContactActivityItemLKLoaded()
                                                     End Function)
                 End If
             End If

@@ -205,31 +205,10 @@ Partial Public Class CardScheduleLineViewModel
                         m_CardTransaction1_CardTransactionLK.ID <> CardTransaction1 Then
                     ' The load runs on a thread-pool task that the getter does not await. Until
                     ' the task assigns the field, every read still sees the cache as empty or
-                    ' mismatched and starts another load. Any exception from FindByIDAsync stays
+                    ' mismatched and starts another load. Any exception from the lookup stays
                     ' inside the task and never reaches the code reading this property.
                     System.Threading.Tasks.Task.Run(Async Function()
-                                                        Dim oLK As DSCardTransactions.tblCardTransactionRow
-                                                        Dim oDP As New DSCardTransactions(CurrentPrinciple, EnvironmentIdentifier)
-                                                        ' The row is fetched with the provider's security
-                                                        ' checking turned off, under the current principal
-                                                        ' and environment.
-                                                        oDP.DisableSecurityChecking = True
-                                                        oLK = Await oDP.Tables.tblCardTransaction.FindByIDAsync(CardTransaction1)
-                                                        ' A missing row is cached as an empty lookup view
-                                                        ' model and raises no broadcast. Listeners therefore
-                                                        ' hear only about rows that were found.
-                                                        If oLK Is Nothing Then
-                                                            m_CardTransaction1_CardTransactionLK = New LKCardTransactionViewModel
-                                                        Else
-                                                            m_CardTransaction1_CardTransactionLK = New LKCardTransactionViewModel(oLK, CurrentPrinciple, ViewModelMode)
-                                                            ' The event is raised on the thread-pool thread, so
-                                                            ' handlers that touch the UI must marshal back
-                                                            ' themselves. The argument reads this property
-                                                            ' again. If the ID still matches, that read just
-                                                            ' returns the cache. If CardTransaction1 changed in
-                                                            ' the meantime, it starts another load.
-                                                            RaiseEvent SystemMessage_Broadcast(Me, New SystemMessageEventArgs(SystemMessageTypeEnum.Message, "RelatedLookupAvailable", CardTransaction1_CardTransactionLK, "CardTransaction1_CardTransactionLK"))
-                                                        End If
+                                                        Await EnsureCardTransaction1_CardTransactionLKLoaded()
                                                     End Function)
                 End If
             End If

@@ -193,7 +193,7 @@ Partial Public Class CardScheduleLineViewModel
                     ' The task is neither awaited nor kept. The getter returns before the load
                     ' ends, and any exception the load raises is not observed here.
                     Task.Run(Async Function()
-                                 Await Me.LoadCardTransaction2_CardTransactionLKAsync()
+                                 Await Me.EnsureCardTransaction2_CardTransactionLKLoaded()
                              End Function)
                 End If
             End If

@@ -28,7 +28,7 @@ Partial Public Class CardScheduleLineViewModel
         If m_CardTransactionManual_CardTransactionLK Is Nothing OrElse m_CardTransactionManual_CardTransactionLK.ID <> CardTransactionManual Then
           ' The task is not awaited, so each get that finds the cache stale starts another load,
           ' and this call never returns its result.
-          Task.Run(Function() LoadCardTransactionManual_CardTransactionLKAsync())
+          Task.Run(Function() EnsureCardTransactionManual_CardTransactionLKLoaded())
         End If
       End If
       ' Every CardTransactionManual_* property below reads through this getter, so they all return

@@ -24,22 +24,17 @@ Partial Public Class CardScheduleLineViewModel
                     ' read made while a load is still pending starts a second load, and the
                     ' callback that runs last decides the cached record.
                     Task.Run(Async Function()
-                                 Await LoadAsyncLookupValue(Of LKContactActivityItemViewModel)(
-                                     Sub(v)
-                                         ' This writes the field directly, not through the
-                                         ' setter. A completed load therefore never changes
-                                         ' the key and never marks the line as modified.
-                                         m_CardTransactionNoticeEmail_ContactActivityItemLK = v
-                                         ' A handler is added to each loaded record, so edits
-                                         ' made later on that record are passed on to this
-                                         ' line.
-                                         AddHandler v.PropertyChanged, AddressOf SynchCardTransactionNoticeEmailMailingValues
-                                         ' The notice is raised after the field is set. A
-                                         ' bound view that re-reads the property then finds a
-                                         ' record whose ID matches the key, and no further
-                                         ' load starts.
-                                         RaisePropertyChanged("CardTransactionNoticeEmail_ContactActivityItemLK")
-                                     End Sub)
+                                 ' The loader fills the field directly, not through the
+                                 ' setter, so a completed load never changes the key and
+                                 ' never marks the line as modified, and raises the change.
+                                 Await EnsureCardTransactionNoticeEmail_ContactActivityItemLKLoaded()
+                                 Dim v = m_CardTransactionNoticeEmail_ContactActivityItemLK
+                                 If v IsNot Nothing Then
+                                     ' A handler is added to each loaded record, so edits
+                                     ' made later on that record are passed on to this
+                                     ' line.
+                                     AddHandler v.PropertyChanged, AddressOf SynchCardTransactionNoticeEmailMailingValues
+                                 End If
                              End Function)
                 End If
             End If
@@ -543,15 +538,17 @@ Partial Public Class CardScheduleLineViewModel
                     ' Fire-and-forget load, the same as for the notice e-mail. Overlapping
                     ' reads can start more than one load.
                     Task.Run(Async Function()
-                                 Await LoadAsyncLookupValue(Of LKContactActivityItemViewModel)(
-                                     Sub(v)
-                                         m_CardTransaction1FailedEmail_ContactActivityItemLK = v
-                                         ' Edits on the loaded first-failure record go to
-                                         ' SynchCardTransaction1FailedEmailMailingValues, not
-                                         ' to the notice handler.
-                                         AddHandler v.PropertyChanged, AddressOf SynchCardTransaction1FailedEmailMailingValues
-                                         RaisePropertyChanged("CardTransaction1FailedEmail_ContactActivityItemLK")
-                                     End Sub)
+                                 ' The loader fills the field directly, not through the
+                                 ' setter, so a completed load never changes the key and
+                                 ' never marks the line as modified, and raises the change.
+                                 Await EnsureCardTransaction1FailedEmail_ContactActivityItemLKLoaded()
+                                 Dim v = m_CardTransaction1FailedEmail_ContactActivityItemLK
+                                 If v IsNot Nothing Then
+                                     ' Edits on the loaded first-failure record go to
+                                     ' SynchCardTransaction1FailedEmailMailingValues, not
+                                     ' to the notice handler.
+                                     AddHandler v.PropertyChanged, AddressOf SynchCardTransaction1FailedEmailMailingValues
+                                 End If
                              End Function)
                 End If
             End If

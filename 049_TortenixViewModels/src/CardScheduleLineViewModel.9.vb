@@ -465,66 +465,18 @@ Partial Public Class CardScheduleLineViewModel
   End Property
 
   ''' <summary>
-  ''' Lazily created lookup for the second failed-payment email. The first read only starts a
-  ''' background task and returns Nothing, so every dependent property below reports Nothing,
-  ''' False, 0 or an empty Guid until the task has stored the lookup and raised LookupLoaded.
+  ''' Lazily loaded lookup for the second failed-payment email. The first read only starts a
+  ''' background load and returns Nothing, so every dependent property below reports Nothing,
+  ''' False, 0 or an empty Guid until the load has stored the lookup and raised its change.
   ''' </summary>
   Public Property CardTransaction2FailedEmail_ContactActivityItemLK As LKContactActivityItemViewModel
     Get
-      ' Checked without the lock so reads after the lookup exists start no task. Several reads
-      ' can still each start a task before the field is set; the second check inside the lock
-      ' settles which one builds the lookup.
+      ' Reads after the lookup exists start no load; several early reads can each start one,
+      ' and the loader settles on the record for the current key.
       If m_CardTransaction2FailedEmail_ContactActivityItemLK Is Nothing AndAlso CardTransaction2FailedEmail IsNot Nothing Then
         System.Threading.Tasks.Task.Run(
         Async Function()
-          Dim oLK As LKContactActivityItemViewModel = Nothing
-
-          SyncLock m_syncobj
-            ' Only the first task to take the lock creates and stores the lookup. Later tasks
-            ' find the field set and leave oLK as Nothing, so they neither fill data nor raise
-            ' LookupLoaded.
-            If m_CardTransaction2FailedEmail_ContactActivityItemLK Is Nothing AndAlso CardTransaction2FailedEmail IsNot Nothing Then
-
-              ' An archived email in normal mode gets an empty lookup with no contact, no email
-              ' ID and no change handler, so its fields stay blank.
-              If CardTransaction2FailedEmail_Archived AndAlso Me.ModeContext = TortenixCoreEnums.ModeContextEnum.NormalMode Then
-                oLK = New LKContactActivityItemViewModel
-              Else
-                oLK = New LKContactActivityItemViewModel(CardTransaction2FailedEmail_ContactID, CardTransaction2FailedEmail)
-                oLK.IsReadOnly = True
-                ' Change notifications are wired only for a lookup built from a contact and
-                ' email ID; the empty archived lookup is not hooked up.
-                AddHandler oLK.PropertyChanged, AddressOf m_CardTransaction2FailedEmail_ContactActivityItemLK_PropertyChanged
-              End If
-              ' Stored inside the lock so that any task waiting on it sees the field set and
-              ' skips creation.
-              m_CardTransaction2FailedEmail_ContactActivityItemLK = oLK
-            End If
-          End SyncLock
-
-          ' Mirrors the test inside the lock: the empty archived lookup is not filled and
-          ' LookupLoaded is not raised for it.
-          If CardTransaction2FailedEmail_Archived _
-                AndAlso Me.ModeContext = TortenixCoreEnums.ModeContextEnum.NormalMode Then
-
-          Else
-
-            If oLK IsNot Nothing Then
-
-              ' Runs after the lock is released, so other reads are not held up while the lookup
-              ' fills its data.
-              Call oLK.SetFieldData("", 0)
-
-              'Set LK value
-              Globals.Logger.LogDebug($"Log_LookupLoaded Loaded: CardTransaction2FailedEmail LINK")
-              ' Raised on a thread-pool thread, because the whole body runs inside Task.Run.
-              ' Listeners should re-read the dependent properties, since their earlier reads
-              ' returned Nothing while loading.
-              RaiseEvent LookupLoaded(Me, New System.EventArgs)
-            End If
-
-          End If
-
+          Await EnsureCardTransaction2FailedEmail_ContactActivityItemLKLoaded()
         End Function)
       End If
       ' Can still be Nothing here when CardTransaction2FailedEmail is set, because the task

@@ -287,7 +287,7 @@ Public Property TotalDue As Decimal
             If Not UserGetFormattedValue(NameOf(DueBy), sFormatted) Then
                 ' Uses ActiveCulture for the month name: a two-digit day, an abbreviated month
                 ' name and a two-digit year, separated by hyphens.
-                sFormatted = String.Format(ActiveCulture, "{0:dd-MMM-yy}", DueBy)
+                sFormatted = String.Format(Threading.Thread.CurrentThread.CurrentUICulture, "{0:dd-MMM-yy}", DueBy)
             End If
             Return sFormatted
         End Get
@@ -1116,7 +1116,7 @@ Public ReadOnly Property InvoiceTransID_TransDate As Date
             If Not UserGetFormattedValue("InvoiceTransID_TransDate", sFormatted) Then
                 ' Dates are formatted in the same day, abbreviated month and two-digit year
                 ' pattern as DueBy, using ActiveCulture.
-                sFormatted = String.Format(ActiveCulture, "{0:dd-MMM-yy}", InvoiceTransID_TransDate)
+                sFormatted = String.Format(Threading.Thread.CurrentThread.CurrentUICulture, "{0:dd-MMM-yy}", InvoiceTransID_TransDate)
             End If
             Return sFormatted
         End Get
@@ -1688,7 +1688,7 @@ Public ReadOnly Property Debtor_DebtAllowanceDate As Date?
                 ' A date with no value formats as "". Otherwise the same day, abbreviated month
                 ' and two-digit year pattern is used in ActiveCulture.
                 If Debtor_DebtAllowanceDate.HasValue Then
-                    sFormatted = String.Format(ActiveCulture, "{0:dd-MMM-yy}", Debtor_DebtAllowanceDate)
+                    sFormatted = String.Format(Threading.Thread.CurrentThread.CurrentUICulture, "{0:dd-MMM-yy}", Debtor_DebtAllowanceDate)
                 End If
             End If
             Return sFormatted
@@ -1948,7 +1948,7 @@ Public ReadOnly Property Debtor_DDStartDate As Date?
             If Not UserGetFormattedValue("Debtor_DDStartDate", sFormatted) Then
                 ' Formatted only when a start date is present; otherwise "".
                 If Debtor_DDStartDate.HasValue Then
-                    sFormatted = String.Format(ActiveCulture, "{0:dd-MMM-yy}", Debtor_DDStartDate)
+                    sFormatted = String.Format(Threading.Thread.CurrentThread.CurrentUICulture, "{0:dd-MMM-yy}", Debtor_DDStartDate)
                 End If
             End If
             Return sFormatted
@@ -1993,7 +1993,7 @@ Public ReadOnly Property Debtor_GiftAidAgreementDate As Date?
             Dim sFormatted As String = ""
             If Not UserGetFormattedValue("Debtor_GiftAidAgreementDate", sFormatted) Then
                 If Debtor_GiftAidAgreementDate.HasValue Then
-                    sFormatted = String.Format(ActiveCulture, "{0:dd-MMM-yy}", Debtor_GiftAidAgreementDate)
+                    sFormatted = String.Format(Threading.Thread.CurrentThread.CurrentUICulture, "{0:dd-MMM-yy}", Debtor_GiftAidAgreementDate)
                 End If
             End If
             Return sFormatted

@@ -756,9 +756,9 @@ Partial Public Class CardTransactionViewModel
             ' and assigns the result through the setter.
             If (Not Debtor = Nothing) Then
                 If Me.m_Debtor_DebtorLK Is Nothing Then
-                    Me.LoadChildFromParentTableAsync("DebtorLK")
+                    Task.Run(Function() Me.EnsureDebtor_DebtorLKLoaded())
                 ElseIf Not Me.m_Debtor_DebtorLK.ID = Me.Debtor Then
-                    Me.LoadChildFromParentTableAsync("DebtorLK")
+                    Task.Run(Function() Me.EnsureDebtor_DebtorLKLoaded())
                 End If
             End If
             Return Me.m_Debtor_DebtorLK

@@ -377,10 +377,9 @@ Partial Public Class CardTransactionViewModel
 
                                  ' This assignment runs on a thread-pool thread, so it can
                                  ' land at any point between reads on the calling thread, and
-                                 ' every read made before it lands sees the old value. If
-                                 ' LoadByID throws, the exception stays inside the discarded
-                                 ' task and the field keeps its previous value.
-                                 m_InvoiceTransID_DLInvoiceLK = Await LKDLInvoiceViewModel.LoadByID(InvoiceTransID)
+                                 ' every read made before it lands sees the old value. If the
+                                 ' load fails, the field keeps its previous value.
+                                 Await EnsureInvoiceTransID_DLInvoiceLKLoaded()
 
                                  Debug.Print("Got LKDLInvoice for " & InvoiceTransID.ToString)
                              End Function)

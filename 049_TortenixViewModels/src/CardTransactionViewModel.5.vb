@@ -27,7 +27,7 @@ Inherits ListModifyItemBaseViewModel
 
                                                 ' This assignment runs on a thread-pool thread,
                                                 ' after the getter that started it has returned.
-                                                m_ParentCardTransaction_CardTransactionLK = Await LKCardTransactionViewModel.GetItemAsync(NewViewModelMode.Lookup, ParentCardTransaction)
+                                                Await EnsureParentCardTransaction_CardTransactionLKLoaded()
 
                                             End Function)
             End If
@@ -944,6 +944,14 @@ Inherits ListModifyItemBaseViewModel
             Return x
         End Get
     End Property
+
+    ''' <summary>
+    ''' The kinds of card transaction held in TransType.
+    ''' </summary>
+    Public Enum PaymentCardTransactionType
+        Payment = 1
+        Refund = 2
+    End Enum
 
     ''' <summary>
     ''' Display name for this record's own TransType, not for the parent's.

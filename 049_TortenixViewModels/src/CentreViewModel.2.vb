@@ -542,12 +542,12 @@ Implements IContactTypeViewModel
 #Region "SubjectLK"
     ''' <summary>
     ''' Returns a new filtered list on each call, so adding to or removing from the result never
-    ''' changes SubjectLK. It is Nothing while SubjectLK is unset. Only entries whose status is
-    ''' Available are kept.
+    ''' changes SubjectLK. It is Nothing while SubjectLK is unset. Only entries that are not
+    ''' archived are kept.
     ''' </summary>
     Public ReadOnly Property AvailableSubjectLK As List(Of LKSubjectViewModel)
         Get
-            Return SubjectLK?.Where(Function(x) x.Status = Enums.SubjectAvailabilityEnum.Available)?.ToList()
+            Return SubjectLK?.Where(Function(x) Not x.Archive)?.ToList()
         End Get
     End Property
 #End Region
@@ -557,9 +557,7 @@ Implements IContactTypeViewModel
 
     Public ReadOnly Property AvailableLedgerCodeLK As List(Of LKLedgerCodeViewModel)
         Get
-            ' Ledger code status is compared against the enum in the core namespace, not the local
-            ' Enums used for subjects.
-            Return LedgerCodeLK?.Where(Function(x) x.Status = Tortenix.Core.ViewModels.TortenixCoreEnums.LedgerCodeAvailabilityEnum.Available)?.ToList()
+            Return LedgerCodeLK?.Where(Function(x) Not x.Archive)?.ToList()
         End Get
     End Property
 #End Region
@@ -569,9 +567,7 @@ Implements IContactTypeViewModel
 
     Public ReadOnly Property AvailableActivityCancelReasonLK As List(Of LKActivityCancelReasonViewModel)
         Get
-            ' Cancel reasons are filtered by their OnWeb flag rather than by Archive, so an
-            ' archived reason still appears if it is flagged for the web.
-            Return ActivityCancelReasonLK?.Where(Function(x) x.OnWeb = True)?.ToList()
+            Return ActivityCancelReasonLK?.Where(Function(x) Not x.Archive)?.ToList()
         End Get
     End Property
 #End Region

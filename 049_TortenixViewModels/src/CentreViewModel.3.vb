@@ -5,7 +5,7 @@ Imports Tortenix.DataProxy
 
 Partial Public Class CentreViewModel
     Inherits Tortenix.Core.ViewModels.RecordCardBaseViewModel(Of Tortenix.Models.CentreModel)
-    Implements Tortenix.Core.ViewModels.IContactTypeViewModel
+    Implements IContactTypeViewModel
 
 #Region "Columns"
 #Region "LK_Manager"

@@ -195,7 +195,7 @@ Partial Public Class CentreViewModel
                         Else
                             ' Only the first entry with a matching CentreID is refreshed, and when
                             ' none matches the list is left unchanged.
-                            Dim ThisLKCentreViewModel As LKCentreViewModel = (From L As LKCentreViewModel In LKCentreViewModelCollection.vmLK Where L.CentreID = Me.CentreID).FirstOrDefault
+                            Dim ThisLKCentreViewModel As LKCentreViewModel = (From L As LKCentreViewModel In LKCentreViewModelCollection.vmLK Where L.ID = Me.CentreID).FirstOrDefault
                             If ThisLKCentreViewModel IsNot Nothing Then
                                 ThisLKCentreViewModel.LKCentreModel = ThisLKCentreModel
                             End If
@@ -210,7 +210,7 @@ Partial Public Class CentreViewModel
 
                 'Try to remove from the list
                 If LKCentreViewModelCollection IsNot Nothing Then
-                    LKCentreViewModel = (From L As LKCentreViewModel In LKCentreViewModelCollection.vmLK Where L.CentreID = Me.CentreID).FirstOrDefault
+                    LKCentreViewModel = (From L As LKCentreViewModel In LKCentreViewModelCollection.vmLK Where L.ID = Me.CentreID).FirstOrDefault
                     Dim LKCentreModel As LKCentreModel = LKCentreViewModel.LKCentreModel
                     LKCentreViewModelCollection.vmLK.Remove(LKCentreViewModel)
                 End If

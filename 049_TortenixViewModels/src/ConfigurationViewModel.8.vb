@@ -171,7 +171,7 @@ Partial Public Class ConfigurationViewModel
 
                             ' Rows are matched on the Configuration key. If no row matches, the
                             ' list is left as it is.
-                            Dim l_LKConfigurationViewModel As LKConfigurationViewModel = LKConfigurationViewModelCollection.VMLK.Where(Function(x) x.Configuration = Configuration).FirstOrDefault()
+                            Dim l_LKConfigurationViewModel As LKConfigurationViewModel = LKConfigurationViewModelCollection.VMLK.Where(Function(x) x.ID = Configuration).FirstOrDefault()
                             If l_LKConfigurationViewModel IsNot Nothing Then
                                 l_LKConfigurationViewModel.LKConfigurationModel = l_LKLookupModel
                             End If
@@ -186,7 +186,7 @@ Partial Public Class ConfigurationViewModel
             ' The row is taken out of the list before the portal delete is sent. If there is no
             ' list, only the delete is sent.
             If LKConfigurationViewModelCollection IsNot Nothing Then
-                l_ConfigurationViewModel = LKConfigurationViewModelCollection.VMLK.Where(Function(x) x.Configuration = Configuration).FirstOrDefault()
+                l_ConfigurationViewModel = LKConfigurationViewModelCollection.VMLK.Where(Function(x) x.ID = Configuration).FirstOrDefault()
                 l_LKConfigurationModel = l_ConfigurationViewModel.LKConfigurationModel
                 LKConfigurationViewModelCollection.VMLK.Remove(l_ConfigurationViewModel)
             End If

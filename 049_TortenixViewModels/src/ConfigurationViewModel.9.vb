@@ -59,6 +59,14 @@ Partial Public Class ConfigurationViewModel
         Me.GetMediaData()
     End Sub
 
+    ''' <summary>
+    ''' The step that follows a saved configuration for its lead times. V5's configuration model
+    ''' holds no lead times, so there is nothing to process and the step succeeds.
+    ''' </summary>
+    Private Function PostProcessLeadTimes() As Task(Of ServerReplyContext)
+        Return Task.FromResult(New ServerReplyContext)
+    End Function
+
     Public Overrides Async Function AfterUpdateUserCode() As Task(Of ServerReplyContext)
         Dim srcReplyPreview As ServerReplyContext = Await Me.UpdateMediaData()
         ' Lead times run only if the logo step succeeded.

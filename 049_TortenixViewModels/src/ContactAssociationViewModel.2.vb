@@ -18,7 +18,7 @@ Partial Public Class ContactAssociationViewModel
             If (Me.ParentCollection IsNot Nothing) Then
                 Return Me.ParentCollection.AvailableContactTagLK
             Else
-                Return ContactTagLK.Where(Function(lk) lk.Deleted = False).ToList
+                Return ContactTagLK.Where(Function(lk) lk.ShowItem).ToList
             End If
         End Get
     End Property

@@ -103,7 +103,7 @@ Partial Public Class ContactViewModel
                     End If
                     If ContactViewModelCollection IsNot Nothing Then
                         For Each MergedContactID As Guid In MergeResult.ObjectList
-                            Dim LKContactViewModel = (From x In ContactViewModelCollection.vmLK Where x.ContactID = MergedContactID).FirstOrDefault
+                            Dim LKContactViewModel = (From x In ContactViewModelCollection.vmLK Where x.ID = MergedContactID).FirstOrDefault
                             If LKContactViewModel IsNot Nothing Then
                                 ContactViewModelCollection.vmLK.Remove(LKContactViewModel)
                             End If
@@ -163,7 +163,7 @@ Partial Public Class ContactViewModel
             ' Tab 0 is Details, which is already loaded, so only other tabs fetch their own data.
             Dim vm = Me.CurrentTabViewModel
 
-            Await vm.GetItem(0)
+            Await vm.GetItemAsync(0)
 
         End If
 

@@ -280,7 +280,7 @@ DoTab:
             ' Editing needs the role's item loaded, so it is fetched only when it is missing.
             If Model.ItemModelBase Is Nothing Then
               Dim Reply As ServerReplyContext =
-                    Await Model.GetItem(0)
+                    Await Model.GetItemAsync(0)
             End If
 
             Return New CommandReplyContext(True)
@@ -288,7 +288,7 @@ DoTab:
           Case "RestoreRecord"
 
             Dim Reply As ServerReplyContext =
-                  Await Model.Restore()
+                  Await Model.RestoreAsync()
 
             ' Restoring changes the tab's state, so the icon colour and the toolbar are
             ' refreshed.
@@ -311,16 +311,20 @@ DoTab:
             mess &= " " & CC.ToString.Substring(15) & " details"
 
             Dim Reply As ServerReplyContext =
-                  Await Model.Delete(mess)
+                  Await Model.DeleteAsync(mess)
 
             If Reply.Success Then
-              If CType(Reply.ResultInformation, DeleteResultEnum) = DeleteResultEnum.SetAsDeleted Then
+              ' The delete archives the role where other records still use it (a soft delete)
+              ' and deletes it otherwise; the role's model shows which.
+              Dim RoleModel = TryCast(Model.ItemModelBase, IRecordCardBaseModel)
+              Dim SetAsDeleted As Boolean = RoleModel IsNot Nothing AndAlso RoleModel.Archive
+              Dim Deleted As Boolean = Model.ItemModelBase IsNot Nothing AndAlso Model.ItemModelBase.WasDeleted
+              If SetAsDeleted Then
                 ' Xor flips this tab's category bit, so a role that was soft-deleted is taken
                 ' off the contact's categories.
                 ItemModel.ContactCategory = ItemModel.ContactCategory Xor CC
               End If
-              If CType(Reply.ResultInformation, DeleteResultEnum) = DeleteResultEnum.SetAsDeleted Or
-                 CType(Reply.ResultInformation, DeleteResultEnum) = DeleteResultEnum.Deleted Then
+              If SetAsDeleted Or Deleted Then
                 ' The tab's role has gone, so the card goes back to the main contact tab.
                 SelectedTabIndex = 0
               End If

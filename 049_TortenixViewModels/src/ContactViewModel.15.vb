@@ -205,7 +205,7 @@ Partial Public Class ContactViewModel
     ''' point never reaches them.
     ''' </summary>
     Private Async Sub CreateNewContactType(ContactTypeViewModel As IRecordCardBaseViewModel)
-        Await ContactTypeViewModel.Add()
+        Await ContactTypeViewModel.AddAsync()
 
         '' set the Type, RecordID, PrimaryKeyValue of the associated record
         ContactTypeViewModel.SetRecordID(ContactID)
@@ -213,7 +213,7 @@ Partial Public Class ContactViewModel
         ' after Add so Add cannot replace them.
         ContactTypeViewModel.ID = ID
 
-        ContactTypeViewModel.ExpandView = True
+        CObj(ContactTypeViewModel).ExpandView = True
 
         ContactTypeViewModel.ViewMode = ViewModeEnum.EditSingleRecord
 

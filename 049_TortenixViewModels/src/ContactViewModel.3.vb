@@ -178,7 +178,7 @@ Public Property BusinessType_IsChecked As Boolean
       If Value = False Then
           BusinessType = Nothing         
       Else
-          ' Checking the box selects the first business type flagged IsContact. If there is none,
+          ' Checking the box selects the first business type not archived. If there is none,
           ' a message is shown and no value is assigned, so the checkbox reads back as unchecked.
           If AvailableBusinessTypeLK.Count = 0 Then
               BaseViewModel.DisplayMessage("Select " & BusinessType_Label, "No 'Business Types' found. Please close this form and define at least one 'Business Type' in order to select this option")
@@ -796,9 +796,9 @@ Public Sub New(ParentRecordCardViewModel As IRecordCardBaseViewModel, ParentCont
    Public ReadOnly Property AvailableBusinessTypeLK As List(Of LKBusinessTypeViewModel)
      Get
          ' Returns Nothing when the lookup list has not been loaded. Otherwise it returns a new
-         ' list holding only the entries flagged IsContact.
+         ' list holding only the entries not archived.
          If BusinessTypeLK Is Nothing Then Return Nothing
-         Return BusinessTypeLK.Where(Function(x) x.IsContact).ToList()
+         Return BusinessTypeLK.Where(Function(x) Not x.Archive).ToList()
      End Get
    End Property
    

@@ -135,9 +135,9 @@ Partial Public Class DLInvoiceLineViewModel
                 Return aLK.ToList()
             Else
                 If VATCodeLK IsNot Nothing Then
-                    ' The default VAT filter keeps only purchase codes, not active ones like the
-                    ' other lookups. The result is Nothing only when neither source has a list.
-                    Return VATCodeLK.Where(Function(c) c.IsPurchase = True).ToList
+                    ' The default VAT filter keeps the codes not archived. The result is Nothing
+                    ' only when neither source has a list.
+                    Return VATCodeLK.Where(Function(c) c.Archive = False).ToList
                 Else
                     Return Nothing
                 End If
@@ -349,9 +349,8 @@ Partial Public Class DLInvoiceLineViewModel
                 Return aLK.ToList()
             Else
                 If ServiceTypeLK IsNot Nothing Then
-                    ' Service types are narrowed to those whose Code is exactly "C", not to active
-                    ' ones.
-                    Return ServiceTypeLK.Where(Function(c) c.Code = "C").ToList
+                    ' Service types are narrowed to those not archived.
+                    Return ServiceTypeLK.Where(Function(c) c.Archive = False).ToList
                 Else
                     Return Nothing
                 End If

@@ -377,7 +377,7 @@ Partial Public Class DLInvoiceViewModel
 
     Public ReadOnly Property AvailableAcademicYearLK() As List(Of LKAcademicYearViewModel)
         Get
-            ' A non-Nothing result from GetAvailableLK takes priority over the InUse filter.
+            ' A non-Nothing result from GetAvailableLK takes priority over the archive filter.
             ' Otherwise, Nothing is returned when no list is loaded. Each call builds a new
             ' list.
             Dim AvailableLK = Me.GetAvailableLK(Of LKAcademicYearViewModel)()
@@ -387,7 +387,7 @@ Partial Public Class DLInvoiceViewModel
             If AcademicYearLK Is Nothing Then
                 Return Nothing
             End If
-            Return AcademicYearLK.Where(Function(lk) lk.InUse).ToList()
+            Return AcademicYearLK.Where(Function(lk) Not lk.Archive).ToList()
         End Get
     End Property
 
@@ -409,7 +409,7 @@ Partial Public Class DLInvoiceViewModel
     Public ReadOnly Property AvailableVATCodeLK() As List(Of LKVATCodeViewModel)
         Get
             ' Same order as AvailableAcademicYearLK: the GetAvailableLK result first, then
-            ' Nothing when no list is loaded, otherwise the InUse entries.
+            ' Nothing when no list is loaded, otherwise the entries not archived.
             Dim AvailableLK = Me.GetAvailableLK(Of LKVATCodeViewModel)()
             If AvailableLK IsNot Nothing Then
                 Return AvailableLK.ToList()
@@ -417,7 +417,7 @@ Partial Public Class DLInvoiceViewModel
             If VATCodeLK Is Nothing Then
                 Return Nothing
             End If
-            Return VATCodeLK.Where(Function(lk) lk.InUse).ToList()
+            Return VATCodeLK.Where(Function(lk) Not lk.Archive).ToList()
         End Get
     End Property
 
@@ -445,7 +445,7 @@ Partial Public Class DLInvoiceViewModel
             If BursaryLK Is Nothing Then
                 Return Nothing
             End If
-            Return BursaryLK.Where(Function(lk) lk.InUse).ToList()
+            Return BursaryLK.Where(Function(lk) Not lk.Archive).ToList()
         End Get
     End Property
 
@@ -473,7 +473,7 @@ Partial Public Class DLInvoiceViewModel
             If RemissionLK Is Nothing Then
                 Return Nothing
             End If
-            Return RemissionLK.Where(Function(lk) lk.InUse).ToList()
+            Return RemissionLK.Where(Function(lk) Not lk.Archive).ToList()
         End Get
     End Property
 
@@ -501,7 +501,7 @@ Partial Public Class DLInvoiceViewModel
             If DiscountCodeLK Is Nothing Then
                 Return Nothing
             End If
-            Return DiscountCodeLK.Where(Function(lk) lk.InUse).ToList()
+            Return DiscountCodeLK.Where(Function(lk) Not lk.Archive).ToList()
         End Get
     End Property
 
@@ -529,7 +529,7 @@ Partial Public Class DLInvoiceViewModel
             If LedgerCodeLK Is Nothing Then
                 Return Nothing
             End If
-            Return LedgerCodeLK.Where(Function(lk) lk.InUse).ToList()
+            Return LedgerCodeLK.Where(Function(lk) Not lk.Archive).ToList()
         End Get
     End Property
 
@@ -557,7 +557,7 @@ Partial Public Class DLInvoiceViewModel
             If UserLK Is Nothing Then
                 Return Nothing
             End If
-            Return UserLK.Where(Function(lk) lk.InUse).ToList()
+            Return UserLK.Where(Function(lk) Not lk.Archive).ToList()
         End Get
     End Property
 
@@ -585,7 +585,7 @@ Partial Public Class DLInvoiceViewModel
             If ServiceTypeLK Is Nothing Then
                 Return Nothing
             End If
-            Return ServiceTypeLK.Where(Function(lk) lk.InUse).ToList()
+            Return ServiceTypeLK.Where(Function(lk) Not lk.Archive).ToList()
         End Get
     End Property
 

@@ -595,10 +595,10 @@ Partial Public Class DebtorViewModel
 	Public Property ExamBoardLK As List(Of LKExamBoardViewModel)
 	Public ReadOnly Property AvailableExamBoardLK As List(Of LKExamBoardViewModel)
 		Get
-			' Each read builds a new list holding only entries marked LKCurrent. Nothing means the
+			' Each read builds a new list holding only entries not archived. Nothing means the
 			' lookup was never assigned, while an empty list means no current entries.
 			If ExamBoardLK IsNot Nothing Then
-				Return (From item In ExamBoardLK Where item.LKCurrent).ToList
+				Return (From item In ExamBoardLK Where Not item.Archive).ToList
 			End If
 			' Callers must handle Nothing as well as an empty list.
 			Return Nothing
@@ -608,7 +608,7 @@ Partial Public Class DebtorViewModel
 	Public ReadOnly Property AvailableLeaveReasonLK As List(Of LKLeaveReasonViewModel)
 		Get
 			If LeaveReasonLK IsNot Nothing Then
-				Return (From item In LeaveReasonLK Where item.LKCurrent).ToList
+				Return (From item In LeaveReasonLK Where Not item.Archive).ToList
 			End If
 			Return Nothing
 		End Get
@@ -617,7 +617,7 @@ Partial Public Class DebtorViewModel
 	Public ReadOnly Property AvailableDiscountCodeLK As List(Of LKDiscountCodeViewModel)
 		Get
 			If DiscountCodeLK IsNot Nothing Then
-				Return (From item In DiscountCodeLK Where item.LKCurrent).ToList
+				Return (From item In DiscountCodeLK Where Not item.Archive).ToList
 			End If
 			Return Nothing
 		End Get
@@ -626,7 +626,7 @@ Partial Public Class DebtorViewModel
 	Public ReadOnly Property AvailableLearningDurationLK As List(Of LKLearningDurationViewModel)
 		Get
 			If LearningDurationLK IsNot Nothing Then
-				Return (From item In LearningDurationLK Where item.LKCurrent).ToList
+				Return (From item In LearningDurationLK Where Not item.Archive).ToList
 			End If
 			Return Nothing
 		End Get
@@ -635,7 +635,7 @@ Partial Public Class DebtorViewModel
 	Public ReadOnly Property AvailableGenreLK As List(Of LKGenreViewModel)
 		Get
 			If GenreLK IsNot Nothing Then
-				Return (From item In GenreLK Where item.LKCurrent).ToList
+				Return (From item In GenreLK Where Not item.Archive).ToList
 			End If
 			Return Nothing
 		End Get
@@ -644,7 +644,7 @@ Partial Public Class DebtorViewModel
 	Public ReadOnly Property AvailableSubjectLK As List(Of LKSubjectViewModel)
 		Get
 			If SubjectLK IsNot Nothing Then
-				Return (From item In SubjectLK Where item.LKCurrent).ToList
+				Return (From item In SubjectLK Where Not item.Archive).ToList
 			End If
 			Return Nothing
 		End Get
@@ -653,7 +653,7 @@ Partial Public Class DebtorViewModel
 	Public ReadOnly Property AvailableLedgerCodeLK As List(Of LKLedgerCodeViewModel)
 		Get
 			If LedgerCodeLK IsNot Nothing Then
-				Return (From item In LedgerCodeLK Where item.LKCurrent).ToList
+				Return (From item In LedgerCodeLK Where Not item.Archive).ToList
 			End If
 			Return Nothing
 		End Get
@@ -662,7 +662,7 @@ Partial Public Class DebtorViewModel
 	Public ReadOnly Property AvailableVATCodeLK As List(Of LKVATCodeViewModel)
 		Get
 			If VATCodeLK IsNot Nothing Then
-				Return (From item In VATCodeLK Where item.LKCurrent).ToList
+				Return (From item In VATCodeLK Where Not item.Archive).ToList
 			End If
 			Return Nothing
 		End Get
@@ -671,7 +671,7 @@ Partial Public Class DebtorViewModel
 	Public ReadOnly Property AvailableServiceTypeLK As List(Of LKServiceTypeViewModel)
 		Get
 			If ServiceTypeLK IsNot Nothing Then
-				Return (From item In ServiceTypeLK Where item.LKCurrent).ToList
+				Return (From item In ServiceTypeLK Where Not item.Archive).ToList
 			End If
 			Return Nothing
 		End Get

@@ -557,14 +557,14 @@ Partial Public Class DiscountCodeViewModel : Inherits RecordCardBaseViewModel(Of
   Public Property ServiceTypeLK As List(Of LKServiceTypeViewModel)
 
   ''' <summary>
-  ''' Each call builds a new list holding only entries whose IsValid is True. It is Nothing, not
+  ''' Each call builds a new list holding only entries not archived. It is Nothing, not
   ''' empty, when the source list has not been set, so callers must test for Nothing before using
   ''' Count.
   ''' </summary>
   Public ReadOnly Property AvailableServiceTypeLK As List(Of LKServiceTypeViewModel)
     Get
       If ServiceTypeLK IsNot Nothing Then
-        Return ServiceTypeLK.Where(Function(x) x.IsValid).ToList
+        Return ServiceTypeLK.Where(Function(x) Not x.Archive).ToList
       Else
         Return Nothing
       End If
@@ -576,7 +576,7 @@ Partial Public Class DiscountCodeViewModel : Inherits RecordCardBaseViewModel(Of
   Public ReadOnly Property AvailableActivitySectionLK As List(Of LKActivitySectionViewModel)
     Get
       If ActivitySectionLK IsNot Nothing Then
-        Return ActivitySectionLK.Where(Function(x) x.IsValid).ToList
+        Return ActivitySectionLK.Where(Function(x) Not x.Archive).ToList
       Else
         Return Nothing
       End If
@@ -588,7 +588,7 @@ Partial Public Class DiscountCodeViewModel : Inherits RecordCardBaseViewModel(Of
   Public ReadOnly Property AvailableActivityLevelLK As List(Of LKActivityLevelViewModel)
     Get
       If ActivityLevelLK IsNot Nothing Then
-        Return ActivityLevelLK.Where(Function(x) x.IsValid).ToList
+        Return ActivityLevelLK.Where(Function(x) Not x.Archive).ToList
       Else
         Return Nothing
       End If
@@ -600,7 +600,7 @@ Partial Public Class DiscountCodeViewModel : Inherits RecordCardBaseViewModel(Of
   Public ReadOnly Property AvailableAuditionLK As List(Of LKAuditionViewModel)
     Get
       If AuditionLK IsNot Nothing Then
-        Return AuditionLK.Where(Function(x) x.IsValid).ToList
+        Return AuditionLK.Where(Function(x) Not x.Archive).ToList
       Else
         Return Nothing
       End If
@@ -612,7 +612,7 @@ Partial Public Class DiscountCodeViewModel : Inherits RecordCardBaseViewModel(Of
   Public ReadOnly Property AvailableExamSessionLK As List(Of LKExamSessionViewModel)
     Get
       If ExamSessionLK IsNot Nothing Then
-        Return ExamSessionLK.Where(Function(x) x.IsValid).ToList
+        Return ExamSessionLK.Where(Function(x) Not x.Archive).ToList
       Else
         Return Nothing
       End If
@@ -624,7 +624,7 @@ Partial Public Class DiscountCodeViewModel : Inherits RecordCardBaseViewModel(Of
   Public ReadOnly Property AvailableEventLK As List(Of LKEventViewModel)
     Get
       If EventLK IsNot Nothing Then
-        Return EventLK.Where(Function(x) x.IsValid).ToList
+        Return EventLK.Where(Function(x) Not x.Archive).ToList
       Else
         Return Nothing
       End If

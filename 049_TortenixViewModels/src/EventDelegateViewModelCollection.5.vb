@@ -24,7 +24,7 @@ Partial Public Class EventDelegateViewModelCollection
 
         'UPDATE
 
-        For Each eventSyncDelegateViewModel As EventDelegateViewModel In Me.vmList.Where(Function(vm) vm.LKEventDelegateViewModel IsNot Nothing AndAlso vm.LKEventDelegateViewModel.ModifyProperties)
+        For Each eventSyncDelegateViewModel As EventDelegateViewModel In Me.vmList.Cast(Of EventDelegateViewModel).Where(Function(vm) vm.LKEventDelegateViewModel IsNot Nothing AndAlso vm.LKEventDelegateViewModel.ModifyProperties)
 
             If eventSyncDelegateViewModel.LKEventDelegateViewModel IsNot Nothing AndAlso eventSyncDelegateViewModel.LKEventDelegateViewModel.ModifyProperties Then
 
@@ -104,9 +104,9 @@ Partial Public Class EventDelegateViewModelCollection
             If Not result.Success Then Return result
         End If
 
-        ' Records marked deleted go through the update call as their offer models, not through the
+        ' Records marked deleted go through the update call as their models, not through the
         ' delete call.
-        Dim elist = Me.vmList.Where(Function(vm) vm.ItemModelBase.IsDeleted).Select(Function(em) em.OfferModel).ToList()
+        Dim elist = Me.vmList.Cast(Of EventDelegateViewModel).Where(Function(vm) vm.ItemModelBase.IsDeleted).Select(Function(em) em.ItemModel).ToList()
 
         ' Reloading details and advancing the progress counter happen only when at least one
         ' record is marked deleted.

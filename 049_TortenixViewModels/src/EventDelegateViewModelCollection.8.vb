@@ -107,7 +107,7 @@ Partial Public Class EventDelegateViewModelCollection
         ' The item is fetched on demand because the booker and pupil details read below come from
         ' it.
         If Me.CurrentListViewModel.ItemModelBase Is Nothing Then
-            ServerReply = Await Me.CurrentListViewModel.GetItem(0)
+            ServerReply = Await CType(Me.CurrentListViewModel, ListModifyItemBaseViewModel).GetItem(0)
 
             If Not ServerReply.Success Then
                 BaseViewModel.DisplayErrorMessage("Re Invite Delegate Failed", ServerReply.ErrorContext, Nothing)

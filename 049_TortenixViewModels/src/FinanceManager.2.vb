@@ -287,7 +287,7 @@ Partial Public Class FinanceManager
             ' An item that is already loaded is not fetched again. Only the lookups that follow
             ' always run.
             If .ItemModelBase Is Nothing Then ' i.e. not already loaded
-                Dim ServerReplyContext As ServerReplyContext = Await .GetItem(0)
+                Dim ServerReplyContext As ServerReplyContext = Await CType(PupilActivityViewModel, ListModifyItemBaseViewModel).GetItem(0)
                 If Not ServerReplyContext.Success Then
                     BaseViewModel.DisplayErrorMessage("Load Event Delegate", ServerReplyContext.ErrorContext, Nothing)
                     Return ServerReplyContext

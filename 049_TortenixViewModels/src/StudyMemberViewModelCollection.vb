@@ -95,7 +95,7 @@ Partial Public Class StudyMemberViewModelCollection
     If Not ParentRecordCardViewModel Is Nothing Then
       ' Adds exactly one stage when any item is dirty, however many items are. The parent must
       ' implement IUpdateableViewModel.
-      If vmList.Where(Function(amn) amn.ItemIsDirty).Count <> 0 Then
+      If vmList.Where(Function(amn) amn.ItemModelBase IsNot Nothing AndAlso amn.ItemModelBase.IsAddedOrModifiedOrDeleted).Count <> 0 Then
         CType(ParentRecordCardViewModel, IUpdateableViewModel).UpdateStages += 1
       End If
     End If
@@ -364,7 +364,7 @@ Partial Public Class StudyMemberViewModelCollection
       If OrgStudyMemberViewModel Is Nothing Then
         ' Without a selection, the first visible member whose Study differs from this
         ' collection's Study is used as the source membership.
-        OrgStudyMemberViewModel = vmFilteredList.FirstOrDefault(Function(amr) amr.Study <> Study)
+        OrgStudyMemberViewModel = vmFilteredList.Cast(Of StudyMemberViewModel).FirstOrDefault(Function(amr) amr.Study <> Study)
       End If
 
       If Not OrgStudyMemberViewModel Is Nothing Then

@@ -24,9 +24,9 @@ Partial Public Class StudyViewModel
             .ShowDebtor = True,
             .AllowWithdrawalAction = Function()
                                          Dim allowed As Boolean = True
-                                         If StudyMemberViewModelCollection.vmFilteredList.Where(Function(x) x.Status = "F").Count = 0 Then allowed = False
+                                         If StudyMemberViewModelCollection.vmFilteredList.Cast(Of StudyMemberViewModel).Where(Function(x) x.Status = "F").Count = 0 Then allowed = False
                                          If allowed Then
-                                             For Each member As StudyMemberViewModel In StudyMemberViewModelCollection.vmFilteredList _
+                                             For Each member As StudyMemberViewModel In StudyMemberViewModelCollection.vmFilteredList.Cast(Of StudyMemberViewModel) _
                                                                          .Where(Function(x) x.Status <> "P")
                                                  Select Case member.Status
                                                      Case "E", "O", "A"

@@ -77,7 +77,7 @@ Partial Public Class TuitionApplicantViewModel
                 If ServiceTypeLK IsNot Nothing Then
                     ' Deleted entries are dropped. ToList builds a new list on each read, so
                     ' callers can reorder or trim it without touching ServiceTypeLK.
-                    Return ServiceTypeLK.Where(Function(x) x.Deleted = False).ToList
+                    Return ServiceTypeLK.Where(Function(x) x.ShowItem).ToList
                 Else
                     ' Nothing, not an empty list, when neither source exists. Bindings must
                     ' accept a null item source.
@@ -121,7 +121,7 @@ Partial Public Class TuitionApplicantViewModel
                 Return av.ToList
             Else
                 If InterestSourceLK IsNot Nothing Then
-                    Return InterestSourceLK.Where(Function(x) x.Deleted = False).ToList
+                    Return InterestSourceLK.Where(Function(x) x.ShowItem).ToList
                 Else
                     Return Nothing
                 End If
@@ -160,7 +160,7 @@ Partial Public Class TuitionApplicantViewModel
                 Return av.ToList
             Else
                 If ProspectusItemLK IsNot Nothing Then
-                    Return ProspectusItemLK.Where(Function(x) x.Deleted = False).ToList
+                    Return ProspectusItemLK.Where(Function(x) x.ShowItem).ToList
                 Else
                     Return Nothing
                 End If
@@ -199,7 +199,7 @@ Partial Public Class TuitionApplicantViewModel
                 Return av.ToList
             Else
                 If TortenixFormLK IsNot Nothing Then
-                    Return TortenixFormLK.Where(Function(x) x.Deleted = False).ToList
+                    Return TortenixFormLK.Where(Function(x) x.ShowItem).ToList
                 Else
                     Return Nothing
                 End If
@@ -239,7 +239,7 @@ Partial Public Class TuitionApplicantViewModel
                 Return av.ToList
             Else
                 If TeacherLK IsNot Nothing Then
-                    Return TeacherLK.Where(Function(x) x.Deleted = False).ToList
+                    Return TeacherLK.Where(Function(x) x.ShowItem).ToList
                 Else
                     Return Nothing
                 End If
@@ -278,7 +278,7 @@ Partial Public Class TuitionApplicantViewModel
                 Return av.ToList
             Else
                 If LeaveReasonLK IsNot Nothing Then
-                    Return LeaveReasonLK.Where(Function(x) x.Deleted = False).ToList
+                    Return LeaveReasonLK.Where(Function(x) x.ShowItem).ToList
                 Else
                     Return Nothing
                 End If
@@ -316,7 +316,7 @@ Partial Public Class TuitionApplicantViewModel
             ElseIf ContactTagLK IsNot Nothing Then
                 ' Detached records drop deleted tags here. The result is a new list on every
                 ' read.
-                Return ContactTagLK.Where(Function(x) x.Deleted = False).ToList
+                Return ContactTagLK.Where(Function(x) x.ShowItem).ToList
             Else
                 Return Nothing
             End If

@@ -238,31 +238,6 @@ Namespace Global.Tortenix.Xperios.ViewModels
 
 
 
-        Public Sub New(ParentCollection As AuditionApplicantViewModelCollection, Attach As Boolean, ItemModel As IBaseModel, _
-      Optional LKViewModel As ILKBaseViewModel = Nothing, Optional ComplexViewModel As Boolean = True)
-            MyBase.New()
-            ' The parent, model, lookup and attach state are set before the row is added to the
-            ' parent's VmList and before the child collections are built from this view model.
-            Me.ParentListCollection = ParentCollection
-            Me.ItemModelBase = ItemModel
-            Me.LKViewModel = LKViewModel
-            Me.Attached = Attach
-            Me.ComplexViewModel = ComplexViewModel
-
-            ' Only attached rows join the parent collection's list; detached ones stay standalone.
-            If Attach Then
-                Me.ParentCollection.VmList.Add(Me)
-            End If
-            Me.ItemTypeDsc = "AuditionApplicants"
-
-            ' Both child collections are created before InitialiseViewModel runs and are never
-            ' Nothing once construction finishes, which the Current... properties rely on.
-            AuditionApplicantItemViewModelCollection = New AuditionApplicantItemViewModelCollection(Me.ParentUpdateableViewModel, Me.ParentContainerViewModel, Me, True)
-            AuditionApplicantTimeSlotViewModelCollection = New AuditionApplicantTimeSlotViewModelCollection(Me.ParentUpdateableViewModel, Me.ParentContainerViewModel, Me, True)
-            InitialiseViewModel()
-
-
-        End Sub
 
 
 
