@@ -776,8 +776,8 @@ Partial Public Class DLRefundViewModel
     ''' this view model.
     ''' </summary>
     Public Overrides Async Function EnsureLedgerItemLoadedAsync() As Task(Of ServerReplyContext)
-        Dim cmdreply = Await EnsureLedgerItemLoadedAsync(New LedgerEntryTypeEnum() {LedgerEntryTypeEnum.DLREFUND})
-        Return cmdreply
+        If ItemModel Is Nothing Then Return Await GetItemAsync()
+        Return New ServerReplyContext
     End Function
 
     ''' <summary>
@@ -798,8 +798,7 @@ Partial Public Class DLRefundViewModel
 
         Select Case Param
             Case Else
-                Dim CR As CommandReplyContext = CommandReplyContext.GetCommandReply(False)
-                Return CR
+                Return Await ProcessCommandAsync(Me, Param)
         End Select
 
     End Function

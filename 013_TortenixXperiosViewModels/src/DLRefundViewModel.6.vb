@@ -6,58 +6,21 @@ Partial Public Class DLRefundViewModel
     Inherits ContactLedgerViewModel
 
 
-    Protected Overrides Async Function CommandActionAsync(pVerb As String) As Task(Of CommandReplyContext)
-        ' Stays False for any UseAs other than DLRefundAuthorise, because that branch leaves
-        ' it unchanged.
-        Dim msg As New CommandReplyContext(False)
-
-        Select Case UseAs
-            Case UseAsEnum.DLRefundAuthorise
-
-                Select Case pVerb
-                    Case "Reject"
-                        Me.RejectRefund()
-                        msg = New CommandReplyContext(True)
-                    Case "Authorise"
-
-                        Dim res As New ServerReplyContext
-                        Using New UnitOfScreenUpdate(Me, "Authorise Refund", 1, 100)
-                            res = Await Me.AuthoriseRefundAsync()
-                        End Using
-
-                        ' Checked only after the Using block has ended, so the error is shown
-                        ' once the screen-update scope is disposed.
-                        If Not res.Success Then
-                            DisplayErrorMessage("Authorise Refund", res.ErrorContext, True, Nothing)
-                        End If
-
-                        ' True even when authorising failed; the failure reaches the user only
-                        ' through the error message above.
-                        msg = New CommandReplyContext(True)
-
-                    Case "Accept"
-                        Me.AcceptRefund()
-                        msg = New CommandReplyContext(True)
-
-                    Case Else
-                        msg = Await Me.DLRefundAuthoriseCommandActionAsync(pVerb)
-
-                End Select
-
-            Case Else
 
 
-        End Select
-
-
-        Return msg
-    End Function
-
-
-    Public Overrides Async Function EnsureDebtor_DebtorLKLoadedAsync() As Task
-
-        Await MyBase.EnsureDebtor_DebtorLKLoadedAsync()
-
+    Public Async Function EnsureDebtor_DebtorLKLoadedAsync() As Task
+        ' The lookup is fetched again only when no debtor lookup is held or its ID differs from
+        ' Debtor. On failure the previous lookup stays in place.
+        If Me.m_Debtor_DebtorLK IsNot Nothing AndAlso (Me.m_Debtor_DebtorLK.ID = Me.Debtor) Then Return
+        Dim ItemReply = Await New Tortenix.Xperios.DataProxy.DebtorProxy(Me.UseMaster, False).DebtorLookupItemAsync(Me.Debtor)
+        If ItemReply.Success Then
+            Me.m_Debtor_DebtorLK = New LKDebtorViewModel With {.LKDebtorModel = ItemReply.Model}
+            Me.RaisePropertyChanged("Debtor_DebtorLK")
+            Me.RaisePropertyChanged("Debtor_DisplayName")
+            Me.LookupPopulated("Debtor_DebtorLK")
+        Else
+            BaseViewModel.DisplayErrorMessage("Lookup Debtor", ItemReply.ErrorContext, Nothing)
+        End If
     End Function
 
 

@@ -9,7 +9,7 @@ Partial Public Class DLRefundViewModel : Inherits ContactLedgerViewModel
 
 #Region "Standard command processing"
 
-    Protected Async Function ProcessCommandAsync(pvIvoiceViewModel As DLRefundViewModel, pvCommand As Object) As Task(Of CommandReplyContext)
+    Protected Overloads Async Function ProcessCommandAsync(pvIvoiceViewModel As DLRefundViewModel, pvCommand As Object) As Task(Of CommandReplyContext)
         Dim vrReplyContext As New CommandReplyContext(False)
 
         ' Only the refund-authorise use is handled. Any other use returns an unhandled reply.
@@ -36,7 +36,7 @@ Partial Public Class DLRefundViewModel : Inherits ContactLedgerViewModel
                         vrReplyContext = New CommandReplyContext(True)
                     ' Other commands fall through to the shared task command handling.
                     Case Else
-                        vrReplyContext = Await pvIvoiceViewModel.ProcessTaskCommandAsync(pvCommand)
+                        vrReplyContext = Await MyBase.ProcessCommandAsync(pvCommand)
                 End Select
 
         End Select

@@ -166,7 +166,7 @@ Public Class DLRefundViewModelCollection
         ' Duplicates are only checked when appending. After a clear the list starts empty, so the
         ' scan over VmList is skipped.
         If ClearList = False Then
-          If Me.VmList.Any(Function(a) (a.ItemModelBase.ID.Value = cModel.ID)) Then Continue For
+          If Me.VmList.Any(Function(a) (a.TransID = cModel.ID)) Then Continue For
         End If
         Await New DLRefundViewModel(Me, True, Nothing, New LKDLRefundViewModel With {.LKDLRefundModel = cModel}, False).InitialiseDataloadAsync()
       Next
@@ -188,7 +188,7 @@ Public Class DLRefundViewModelCollection
       If cServerRLKModelListReply.Success = False Then Return cServerRLKModelListReply.ToServerReplyContext
       For Each cModel In cServerRLKModelListReply.ModelList
         If ClearList = False Then
-          If Me.VmList.Any(Function(a) (a.ItemModelBase.ID.Value = cModel.ID)) Then Continue For
+          If Me.VmList.Any(Function(a) (a.TransID = cModel.ID)) Then Continue For
         End If
         Await New DLRefundViewModel(Me, True, Nothing, New LKDLRefundViewModel With {.LKDLRefundModel = cModel}, False).InitialiseDataloadAsync()
       Next
@@ -209,7 +209,7 @@ Public Class DLRefundViewModelCollection
       If cServerRLKModelListReply.Success = False Then Return cServerRLKModelListReply.ToServerReplyContext
       For Each cModel In cServerRLKModelListReply.ModelList
         If ClearList = False Then
-          If Me.VmList.Any(Function(a) (a.ItemModelBase.ID.Value = cModel.ID)) Then Continue For
+          If Me.VmList.Any(Function(a) (a.TransID = cModel.ID)) Then Continue For
         End If
         Await New DLRefundViewModel(Me, True, Nothing, New LKDLRefundViewModel With {.LKDLRefundModel = cModel}, False).InitialiseDataloadAsync()
       Next
@@ -230,7 +230,7 @@ Public Class DLRefundViewModelCollection
       If cServerRLKModelListReply.Success = False Then Return cServerRLKModelListReply.ToServerReplyContext
       For Each cModel In cServerRLKModelListReply.ModelList
         If ClearList = False Then
-          If Me.VmList.Any(Function(a) (a.ItemModelBase.ID.Value = cModel.ID)) Then Continue For
+          If Me.VmList.Any(Function(a) (a.TransID = cModel.ID)) Then Continue For
         End If
         Await New DLRefundViewModel(Me, True, Nothing, New LKDLRefundViewModel With {.LKDLRefundModel = cModel}, False).InitialiseDataloadAsync()
       Next
@@ -266,7 +266,7 @@ Public Class DLRefundViewModelCollection
     Await cDLRefundViewModel.InitialiseDataloadAsync()
     ' This is a bit-flag test. Refund lines are loaded only when the DLRefundLines bit is set in
     ' the dependants flag.
-    If (DLRefundDependantsFlag And DLRefundDependantEnum.DLRefundLines) <> 0 Then
+    If (DLRefundDependantsFlag And DLRefundDependantEnum.DLRefundLineModel) <> 0 Then
       Await cDLRefundViewModel.DLRefundLineViewModelCollection.LoadDependantListAsync(cDLRefundModelReply.Model.DLRefundLineModels)
     End If
     ' Only a top-level collection loads its own lookups. A dependency collection is created with
@@ -393,7 +393,7 @@ Public Class DLRefundViewModelCollection
   Public Async Function LoadDependantListAsync(ByVal ItemList As List(Of DLRefundModel)) As Task
 
     For Each cDLRefundModel In ItemList
-      Dim cDLRefundViewModel As DLRefundViewModel = Me.VmList.Where(Function(a) a.ItemModelBase.ID.Value = cDLRefundModel.ID).FirstOrDefault
+      Dim cDLRefundViewModel As DLRefundViewModel = Me.VmList.Where(Function(a) a.TransID = cDLRefundModel.TransID).FirstOrDefault
       If cDLRefundViewModel Is Nothing Then
         cDLRefundViewModel = New DLRefundViewModel(Me, True, cDLRefundModel, Nothing, False)
       Else

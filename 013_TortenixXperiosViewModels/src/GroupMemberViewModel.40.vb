@@ -141,18 +141,6 @@ Partial Public Class GroupMemberViewModel
         End Set
     End Property
 
-    Private m_AddPupilToGroupMemberViewModel As ProcessGroupMemberViewModel
-    Public Property ProcessGroupMemberViewModel As ProcessGroupMemberViewModel
-        Get
-            Return m_AddPupilToGroupMemberViewModel
-        End Get
-        Set(value As ProcessGroupMemberViewModel)
-            If ChangePropertyValue(Of ProcessGroupMemberViewModel)(m_AddPupilToGroupMemberViewModel, value) Then
-                RaisePropertyChanged(NameOf(ProcessGroupMemberViewModel))
-            End If
-        End Set
-    End Property
-
     Public Overrides ReadOnly Property ProgressedTo As Guid?
         Get
             Return LKGroupMemberViewModel?.ProgressedTo

@@ -596,7 +596,7 @@ Partial Public Class HireViewModel
         Get
             ' Designer sample. It is not Undefined, so a CONTROLLED check on it would show the
             ' field.
-            If Bootstrapper.IsDesignMode Then Return ContactCategoryEnum.Secondary_Contact
+            If Bootstrapper.IsDesignMode Then Return ContactCategoryEnum.Debtor
             Return Debtor_DebtorLK()?.ContactCategory
         End Get
     End Property

@@ -61,7 +61,7 @@ Partial Public Class HireViewModel
             ' With no debtor loaded, the assigned value is dropped without any error.
             If lk Is Nothing Then Return
 
-            lk.County = value
+            lk.LKDebtorModel.County = value
         End Set
     End Property
 
@@ -119,7 +119,7 @@ Partial Public Class HireViewModel
             Dim lk = Me.Debtor_DebtorLK
             If lk Is Nothing Then Return
 
-            lk.PostCode = value
+            lk.LKDebtorModel.PostCode = value
         End Set
     End Property
 
@@ -175,7 +175,7 @@ Partial Public Class HireViewModel
             Dim lk = Me.Debtor_DebtorLK
             If lk Is Nothing Then Return
 
-            lk.Email = value
+            lk.LKDebtorModel.Email = value
         End Set
     End Property
 
@@ -231,7 +231,7 @@ Partial Public Class HireViewModel
             Dim lk = Me.Debtor_DebtorLK
             If lk Is Nothing Then Return
 
-            lk.FinanceEmail = value
+            lk.LKDebtorModel.FinanceEmail = value
         End Set
     End Property
 
@@ -255,7 +255,7 @@ Partial Public Class HireViewModel
             Dim lk = Me.Debtor_DebtorLK
             If lk Is Nothing Then Return
 
-            lk.Mobile1 = value
+            lk.LKDebtorModel.Mobile1 = value
         End Set
     End Property
 
@@ -279,7 +279,7 @@ Partial Public Class HireViewModel
             Dim lk = Me.Debtor_DebtorLK
             If lk Is Nothing Then Return
 
-            lk.LandLine1 = value
+            lk.LKDebtorModel.LandLine1 = value
         End Set
     End Property
 
@@ -303,7 +303,7 @@ Partial Public Class HireViewModel
             Dim lk = Me.Debtor_DebtorLK
             If lk Is Nothing Then Return
 
-            lk.ZendevioContactID = value
+            lk.LKDebtorModel.ZendevioContactID = value
         End Set
     End Property
 
@@ -330,7 +330,7 @@ Partial Public Class HireViewModel
 
             ' The value is written to the debtor lookup and not to this row, so it changes the
             ' debtor record shared by this lookup.
-            lk.BlockAllCommunication = value
+            lk.LKDebtorModel.BlockAllCommunication = value
         End Set
     End Property
 
@@ -356,7 +356,7 @@ Partial Public Class HireViewModel
             Dim lk = Me.Debtor_DebtorLK
             If lk Is Nothing Then Return
 
-            lk.Archive = value
+            lk.LKDebtorModel.Archive = value
         End Set
     End Property
 

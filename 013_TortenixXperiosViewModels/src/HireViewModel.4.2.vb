@@ -19,6 +19,7 @@ Partial Public Class HireViewModel
         Me.LKViewModel = LKViewModel
         Me.Attached = Attach
         Me.ComplexViewModel = ComplexViewModel
+        Me.HireAssignmentViewModelCollection = New HireAssignmentViewModelCollection(Me.RootViewModel, Me)
 
         'Add to parent collection
         If Attach Then Me.ParentCollection.VmList.Add(Me)

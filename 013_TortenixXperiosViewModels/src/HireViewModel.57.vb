@@ -7,23 +7,6 @@ Partial Public Class HireViewModel
 
 #Region " Custom Methods "
 
-    ''' <summary>
-    ''' The RemissionEvidenceViewModelCollection must already be loaded by
-    ''' LoadRemissionEvidenceAsync. An empty list gives 0, and amounts of 12.50 and 7.50 give
-    ''' 20.00.
-    ''' </summary>
-    Public Function GetAllRemissionsValue() As Decimal
-
-        Dim lAmount As Decimal = 0
-
-        For Each lItem As RemissionEvidenceViewModel In RemissionEvidenceViewModelCollection.VmList
-            lAmount = lAmount + lItem.AmountRemitted
-        Next
-
-        Return lAmount
-
-    End Function
-
 #End Region
 
 #Region " Async Methods "
@@ -37,7 +20,7 @@ Partial Public Class HireViewModel
         ' later calls return a default reply without fetching again.
         If RemissionEvidenceViewModelCollection Is Nothing Then
 
-            RemissionEvidenceViewModelCollection = New RemissionEvidenceViewModelCollection
+            RemissionEvidenceViewModelCollection = New RemissionEvidenceViewModelCollection(RootViewModel, Me, True)
             RemissionEvidenceViewModelCollection.InitialiseViewModel()
 
             lReply = Await RemissionEvidenceViewModelCollection.GetItemsByHireIDAsync(HireID)
@@ -99,73 +82,6 @@ Partial Public Class HireViewModel
 
     End Function
 
-    Public Async Function LoadTeacherContactAsync() As Task(Of ServerReplyContext)
-
-        Dim lReply As ServerReplyContext = New ServerReplyContext
-
-        ' With no TeacherID, or an already loaded contact, this returns a new reply without
-        ' any lookup.
-        If m_TeacherContactViewModel Is Nothing AndAlso TeacherID.HasValue Then
-
-            m_TeacherContactViewModel = New ContactViewModel(ParentUpdateableViewModel, ParentContainerViewModel, Me, True) With {.ID = TeacherID.Value}
-
-            lReply = Await m_TeacherContactViewModel.GetLookupItemAsync()
-
-            If Not lReply.Success Then
-                DisplayErrorMessage("LoadAsync Teacher Contact Lookup", lReply.ErrorContext, Nothing)
-            Else
-                RaisePropertyChanged("TeacherContactViewModel")
-            End If
-
-        End If
-
-        Return lReply
-
-    End Function
-
-    Public Async Function LoadSchoolContactAsync() As Task(Of ServerReplyContext)
-
-        Dim lReply As ServerReplyContext = New ServerReplyContext
-
-        If m_SchoolContactViewModel Is Nothing AndAlso SchoolID.HasValue Then
-
-            m_SchoolContactViewModel = New ContactViewModel(ParentUpdateableViewModel, ParentContainerViewModel, Me, True) With {.ID = SchoolID.Value}
-
-            lReply = Await m_SchoolContactViewModel.GetLookupItemAsync()
-
-            If Not lReply.Success Then
-                DisplayErrorMessage("LoadAsync School Contact Lookup", lReply.ErrorContext, Nothing)
-            Else
-                RaisePropertyChanged("SchoolContactViewModel")
-            End If
-
-        End If
-
-        Return lReply
-
-    End Function
-
-    Public Async Function LoadCentreContactAsync() As Task(Of ServerReplyContext)
-
-        Dim lReply As ServerReplyContext = New ServerReplyContext
-
-        If m_CentreContactViewModel Is Nothing AndAlso CentreID.HasValue Then
-
-            m_CentreContactViewModel = New ContactViewModel(ParentUpdateableViewModel, ParentContainerViewModel, Me, True) With {.ID = CentreID.Value}
-
-            lReply = Await m_CentreContactViewModel.GetLookupItemAsync()
-
-            If Not lReply.Success Then
-                DisplayErrorMessage("LoadAsync Centre Contact Lookup", lReply.ErrorContext, Nothing)
-            Else
-                RaisePropertyChanged("CentreContactViewModel")
-            End If
-
-        End If
-
-        Return lReply
-
-    End Function
 
     Public Async Function AssignResourceAsync(pResource As LKResourceModel, pProvided As Boolean, pDateReturnDue As Date?) As Task
 

@@ -35,7 +35,7 @@ Partial Public Class HireViewModel
         End Get
     End Property
 
-    <VSDataLink("tblHire", "Quantity")>
+    <VSEditor("tblHire", "Quantity")>
     Public Overrides Property Quantity() As Integer
         '  Get the value from the model
         '  -----------------------------------------------------------------------------
@@ -150,7 +150,7 @@ Partial Public Class HireViewModel
         End Get
     End Property
 
-    <VSDataLink("tblHire", "Remission")>
+    <VSEditor("tblHire", "Remission")>
     Public Overrides Property Remission() As System.Guid?
         '  Get the value from the model
         '  -----------------------------------------------------------------------------
@@ -313,7 +313,7 @@ Partial Public Class HireViewModel
         End Get
     End Property
 
-    <VSDataLink("tblHire", "RemissionAmt")>
+    <VSEditor("tblHire", "RemissionAmt")>
     Public Overrides Property RemissionAmt() As Decimal
         '  Get the value from the model
         '  -----------------------------------------------------------------------------
@@ -661,7 +661,7 @@ Partial Public Class HireViewModel
         End Get
     End Property
 
-    <VSDataLink("tblHire", "SiblingDiscount")>
+    <VSEditor("tblHire", "SiblingDiscount")>
     Public Overrides Property SiblingDiscount() As Decimal
         '  Get the value from the model
         '  -----------------------------------------------------------------------------

@@ -16,19 +16,6 @@ Partial Public Class SLAViewModel
         AcademicYearTermLK = AcademicYearTerm
     End Enum
 
-    ''' <summary>
-    ''' Completes only when the Async variant finishes, and its exceptions reach the caller through
-    ''' this task.
-    ''' </summary>
-    Private Async Function EnsureContactID_ContactLKLoaded() As Task
-        Await EnsureContactID_ContactLKLoadedAsync()
-    End Function
-    ''' <summary>
-    ''' Same await-through pattern, for the signatory's contact list.
-    ''' </summary>
-    Private Async Function EnsureSignedBy_ContactLKLoaded() As Task
-        Await EnsureSignedBy_ContactLKLoadedAsync()
-    End Function
 
 
 End Class

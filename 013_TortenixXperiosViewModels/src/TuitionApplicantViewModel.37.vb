@@ -84,7 +84,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     'Check for Visibility on Property Name or Value
                     Select Case Me.ViewMode
-                        Case TortenixCoreEnums.ViewModes.EditMode
+                        Case TortenixCoreEnums.ViewModeEnum.EditMode
                             ' In EditMode an empty date is hidden. Every other view mode shows the
                             ' field even when it is empty.
                             Return If(Me.TeacherID_SafeguardingTraining Is Nothing, False, True)
@@ -136,7 +136,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     'Check for Visibility on Property Name or Value
                     Select Case Me.ViewMode
-                        Case TortenixCoreEnums.ViewModes.EditMode
+                        Case TortenixCoreEnums.ViewModeEnum.EditMode
                             ' A missing last observation date is hidden only in EditMode.
                             Return If(Me.TeacherID_LastObservation Is Nothing, False, True)
                         Case Else
@@ -178,7 +178,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     'Check for Visibility on Property Name or Value
                     Select Case Me.ViewMode
-                        Case TortenixCoreEnums.ViewModes.EditMode
+                        Case TortenixCoreEnums.ViewModeEnum.EditMode
                             ' In VB, comparing a String with "" is also True when the string is
                             ' Nothing. So in EditMode this hides the field both when no teacher is
                             ' linked and when the value is blank, while a value of only spaces
@@ -222,7 +222,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     'Check for Visibility on Property Name or Value
                     Select Case Me.ViewMode
-                        Case TortenixCoreEnums.ViewModes.EditMode
+                        Case TortenixCoreEnums.ViewModeEnum.EditMode
                             ' JobRole is a Guid?, not text, so the EditMode check tests for
                             ' Nothing rather than comparing with "".
                             Return If(Me.TeacherID_JobRole Is Nothing, False, True)
@@ -277,7 +277,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     'Check for Visibility on Property Name or Value
                     Select Case Me.ViewMode
-                        Case TortenixCoreEnums.ViewModes.EditMode
+                        Case TortenixCoreEnums.ViewModeEnum.EditMode
                             ' A missing date is hidden in EditMode and shown in every other view
                             ' mode.
                             Return If(Me.TeacherID_LastObservation1 Is Nothing, False, True)
@@ -317,7 +317,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     'Check for Visibility on Property Name or Value
                     Select Case Me.ViewMode
-                        Case TortenixCoreEnums.ViewModes.EditMode
+                        Case TortenixCoreEnums.ViewModeEnum.EditMode
                             ' Nothing and "" both hide the notes in EditMode.
                             Return If(Me.TeacherID_SafeguardingNotes = "", False, True)
                         Case Else
@@ -357,7 +357,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     'Check for Visibility on Property Name or Value
                     Select Case Me.ViewMode
-                        Case TortenixCoreEnums.ViewModes.EditMode
+                        Case TortenixCoreEnums.ViewModeEnum.EditMode
                             ' Nothing and "" both hide the observation notes in EditMode, and
                             ' other view modes always show them.
                             Return If(Me.TeacherID_ObservationNotes = "", False, True)
@@ -409,7 +409,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     'Check for Visibility on Property Name or Value
                     Select Case Me.ViewMode
-                        Case TortenixCoreEnums.ViewModes.EditMode
+                        Case TortenixCoreEnums.ViewModeEnum.EditMode
                             ' A missing expiry date is hidden only in EditMode, so other view
                             ' modes show an empty PLIExpires field.
                             Return If(Me.TeacherID_PLIExpires Is Nothing, False, True)
@@ -449,7 +449,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     'Check for Visibility on Property Name or Value
                     Select Case Me.ViewMode
-                        Case TortenixCoreEnums.ViewModes.EditMode
+                        Case TortenixCoreEnums.ViewModeEnum.EditMode
                             ' Nothing and "" both hide PLINotes in EditMode.
                             Return If(Me.TeacherID_PLINotes = "", False, True)
                         Case Else
@@ -489,7 +489,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     'Check for Visibility on Property Name or Value
                     Select Case Me.ViewMode
-                        Case TortenixCoreEnums.ViewModes.EditMode
+                        Case TortenixCoreEnums.ViewModeEnum.EditMode
                             ' Nothing and "" both hide the emergency contact name in EditMode.
                             Return If(Me.TeacherID_EmergencyContactName = "", False, True)
                         Case Else
@@ -529,7 +529,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     'Check for Visibility on Property Name or Value
                     Select Case Me.ViewMode
-                        Case TortenixCoreEnums.ViewModes.EditMode
+                        Case TortenixCoreEnums.ViewModeEnum.EditMode
                             ' Nothing and "" both hide the emergency contact number in EditMode.
                             Return If(Me.TeacherID_EmergencyContactTelNo = "", False, True)
                         Case Else
@@ -569,7 +569,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     'Check for Visibility on Property Name or Value
                     Select Case Me.ViewMode
-                        Case TortenixCoreEnums.ViewModes.EditMode
+                        Case TortenixCoreEnums.ViewModeEnum.EditMode
                             ' Nothing and "" both hide the emergency contact email in EditMode.
                             Return If(Me.TeacherID_EmergencyContactEmail = "", False, True)
                         Case Else
@@ -609,7 +609,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     'Check for Visibility on Property Name or Value
                     Select Case Me.ViewMode
-                        Case TortenixCoreEnums.ViewModes.EditMode
+                        Case TortenixCoreEnums.ViewModeEnum.EditMode
                             Return True
                         Case Else
                             Return True
@@ -654,7 +654,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     'Check for Visibility on Property Name or Value
                     Select Case Me.ViewMode
-                        Case TortenixCoreEnums.ViewModes.EditMode
+                        Case TortenixCoreEnums.ViewModeEnum.EditMode
                             ' Nothing and "" both hide the title in EditMode, as for the other
                             ' text fields.
                             Return If(Me.TeacherID_Title = "", False, True)
@@ -694,7 +694,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     'Check for Visibility on Property Name or Value
                     Select Case Me.ViewMode
-                        Case TortenixCoreEnums.ViewModes.EditMode
+                        Case TortenixCoreEnums.ViewModeEnum.EditMode
                             ' Nothing and "" both hide the first name in EditMode.
                             Return If(Me.TeacherID_FirstName = "", False, True)
                         Case Else
@@ -735,7 +735,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     'Check for Visibility on Property Name or Value
                     Select Case Me.ViewMode
-                        Case TortenixCoreEnums.ViewModes.EditMode
+                        Case TortenixCoreEnums.ViewModeEnum.EditMode
                             ' Nothing and "" both hide the last name in EditMode.
                             Return If(Me.TeacherID_LastName = "", False, True)
                         Case Else
@@ -776,7 +776,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     'Check for Visibility on Property Name or Value
                     Select Case Me.ViewMode
-                        Case TortenixCoreEnums.ViewModes.EditMode
+                        Case TortenixCoreEnums.ViewModeEnum.EditMode
                             ' Nothing and "" both hide the email in EditMode.
                             Return If(Me.TeacherID_Email = "", False, True)
                         Case Else
@@ -817,7 +817,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     'Check for Visibility on Property Name or Value
                     Select Case Me.ViewMode
-                        Case TortenixCoreEnums.ViewModes.EditMode
+                        Case TortenixCoreEnums.ViewModeEnum.EditMode
                             ' Nothing and "" both hide the work email in EditMode.
                             Return If(Me.TeacherID_WorkEmail = "", False, True)
                         Case Else
@@ -858,7 +858,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     'Check for Visibility on Property Name or Value
                     Select Case Me.ViewMode
-                        Case TortenixCoreEnums.ViewModes.EditMode
+                        Case TortenixCoreEnums.ViewModeEnum.EditMode
                             ' Nothing and "" both hide Mobile1 in EditMode, and other view modes
                             ' always show it.
                             Return If(Me.TeacherID_Mobile1 = "", False, True)

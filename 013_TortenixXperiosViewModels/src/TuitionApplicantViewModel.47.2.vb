@@ -68,7 +68,7 @@ Partial Public Class TuitionApplicantViewModel
         Get
             If TransferedFrom IsNot Nothing Then
                 If m_TransferedFrom_TuitionApplicantLK Is Nothing OrElse m_TransferedFrom_TuitionApplicantLK.ID <> TransferedFrom Then
-                    Task.Run(Async Function() Await EnsureTransferedFrom_TuitionApplicantLKLoadedAsync())
+                    Task.Run(Function() EnsureTransferedFrom_TuitionApplicantLKLoadedAsync())
                 End If
             Else
                 m_TransferedFrom_TuitionApplicantLK = Nothing

@@ -117,7 +117,7 @@ Partial Public Class TuitionApplicantViewModel
 
                 ' Matching is by teaching group, and a new entry is built only where no view
                 ' model for that group is already listed.
-                Dim DiaryViewModel = PupilDiaryViewModels.Where(Function(tm) tm.VenueTeachingGroupID = DiaryItem.VenueTeachingGroupID).FirstOrDefault
+                Dim DiaryViewModel = PupilDiaryViewModels.Where(Function(tm) tm.TeachingGroup = DiaryItem.TeachingGroup).FirstOrDefault
 
                 If DiaryViewModel Is Nothing Then
 
@@ -137,7 +137,7 @@ Partial Public Class TuitionApplicantViewModel
                             .SessionNo = DiaryItem.SessionNo,
                             .DiaryEntryType = "S",
                             .TaskResult = Nothing,
-                            .ContactCategory = ContactCategoryTypeEnum.ActiveTuitionPupil,
+                            .ContactCategory = XperiosEnums.ContactCategoryEnum.Pupil,
                             .VenueRoom = DiaryItem.VenueRoom,
                             .AllDayEvent = False,
                             .Reminder = False,

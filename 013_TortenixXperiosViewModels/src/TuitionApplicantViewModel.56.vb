@@ -132,7 +132,7 @@ line118:
             ' StartDate and not from term bounds.
             newTerm = 0
         End If
-        Me.ActivityPlanYearViewModel.SelectedWeekStart = New ActivityPlanYearViewModel.WeekStartViewModel(1, Me.StartDate)
+        Me.ActivityPlanYearViewModel.SelectedWeekStart = New ActivityPlanYearViewModel.WeekStartViewModel(1, Me.StartDate, newTerm)
         Me.ActivityPlanViewModel.StartDate = Me.StartDate
         Me.ActivityPlanYearViewModel.DiariseFromAcademicYearTerm = Nothing
         Me.ActivityPlanYearViewModel.PrepareForEdit()
@@ -145,19 +145,19 @@ line118:
         ' cases 0 and 1 count entries with no TermDate explicitly.
         Select Case newTerm
             Case 0
-                Me.ActivityPlanYearViewModel.Term1Sessions = Me.ParentCollection.DiaryViewModelCollection.VmList.Where(Function(t) t.TermDate Is Nothing OrElse (t.TermDate >= Me.ActivityPlanYearViewModel.StartDate)).Count
+                Me.ActivityPlanYearViewModel.Term1Sessions = Me.ParentCollection.DiaryViewModelCollection.VmList.Where(Function(t) t.StartDateTime Is Nothing OrElse (t.StartDateTime >= Me.ActivityPlanYearViewModel.Term1StartDate)).Count
             Case 1
-                Me.ActivityPlanYearViewModel.Term1Sessions = Me.ParentCollection.DiaryViewModelCollection.VmList.Where(Function(t) t.TermDate Is Nothing OrElse (t.TermDate >= Me.ActivityPlanYearViewModel.LKAcademicYearTerm1ViewModel.FromDate AndAlso t.TermDate <= Me.ActivityPlanYearViewModel.LKAcademicYearTerm1ViewModel.ToDate)).Count
+                Me.ActivityPlanYearViewModel.Term1Sessions = Me.ParentCollection.DiaryViewModelCollection.VmList.Where(Function(t) t.StartDateTime Is Nothing OrElse (t.StartDateTime >= Me.ActivityPlanYearViewModel.LKAcademicYearTerm1ViewModel.FromDate AndAlso t.StartDateTime <= Me.ActivityPlanYearViewModel.LKAcademicYearTerm1ViewModel.ToDate)).Count
             Case 2
-                Me.ActivityPlanYearViewModel.Term2Sessions = Me.ParentCollection.DiaryViewModelCollection.VmList.Where(Function(t) t.TermDate >= Me.ActivityPlanYearViewModel.LKAcademicYearTerm2ViewModel.FromDate AndAlso t.TermDate <= Me.ActivityPlanYearViewModel.LKAcademicYearTerm2ViewModel.ToDate).Count
+                Me.ActivityPlanYearViewModel.Term2Sessions = Me.ParentCollection.DiaryViewModelCollection.VmList.Where(Function(t) t.StartDateTime >= Me.ActivityPlanYearViewModel.LKAcademicYearTerm2ViewModel.FromDate AndAlso t.StartDateTime <= Me.ActivityPlanYearViewModel.LKAcademicYearTerm2ViewModel.ToDate).Count
             Case 3
-                Me.ActivityPlanYearViewModel.Term3Sessions = Me.ParentCollection.DiaryViewModelCollection.VmList.Where(Function(t) t.TermDate >= Me.ActivityPlanYearViewModel.LKAcademicYearTerm3ViewModel.FromDate AndAlso t.TermDate <= Me.ActivityPlanYearViewModel.LKAcademicYearTerm3ViewModel.ToDate).Count
+                Me.ActivityPlanYearViewModel.Term3Sessions = Me.ParentCollection.DiaryViewModelCollection.VmList.Where(Function(t) t.StartDateTime >= Me.ActivityPlanYearViewModel.LKAcademicYearTerm3ViewModel.FromDate AndAlso t.StartDateTime <= Me.ActivityPlanYearViewModel.LKAcademicYearTerm3ViewModel.ToDate).Count
             Case 4
-                Me.ActivityPlanYearViewModel.Term4Sessions = Me.ParentCollection.DiaryViewModelCollection.VmList.Where(Function(t) t.TermDate >= Me.ActivityPlanYearViewModel.LKAcademicYearTerm4ViewModel.FromDate AndAlso t.TermDate <= Me.ActivityPlanYearViewModel.LKAcademicYearTerm4ViewModel.ToDate).Count
+                Me.ActivityPlanYearViewModel.Term4Sessions = Me.ParentCollection.DiaryViewModelCollection.VmList.Where(Function(t) t.StartDateTime >= Me.ActivityPlanYearViewModel.LKAcademicYearTerm4ViewModel.FromDate AndAlso t.StartDateTime <= Me.ActivityPlanYearViewModel.LKAcademicYearTerm4ViewModel.ToDate).Count
             Case 5
-                Me.ActivityPlanYearViewModel.Term5Sessions = Me.ParentCollection.DiaryViewModelCollection.VmList.Where(Function(t) t.TermDate >= Me.ActivityPlanYearViewModel.LKAcademicYearTerm5ViewModel.FromDate AndAlso t.TermDate <= Me.ActivityPlanYearViewModel.LKAcademicYearTerm5ViewModel.ToDate).Count
+                Me.ActivityPlanYearViewModel.Term5Sessions = Me.ParentCollection.DiaryViewModelCollection.VmList.Where(Function(t) t.StartDateTime >= Me.ActivityPlanYearViewModel.LKAcademicYearTerm5ViewModel.FromDate AndAlso t.StartDateTime <= Me.ActivityPlanYearViewModel.LKAcademicYearTerm5ViewModel.ToDate).Count
             Case 6
-                Me.ActivityPlanYearViewModel.Term6Sessions = Me.ParentCollection.DiaryViewModelCollection.VmList.Where(Function(t) t.TermDate >= Me.ActivityPlanYearViewModel.LKAcademicYearTerm6ViewModel.FromDate AndAlso t.TermDate <= Me.ActivityPlanYearViewModel.LKAcademicYearTerm6ViewModel.ToDate).Count
+                Me.ActivityPlanYearViewModel.Term6Sessions = Me.ParentCollection.DiaryViewModelCollection.VmList.Where(Function(t) t.StartDateTime >= Me.ActivityPlanYearViewModel.LKAcademicYearTerm6ViewModel.FromDate AndAlso t.StartDateTime <= Me.ActivityPlanYearViewModel.LKAcademicYearTerm6ViewModel.ToDate).Count
         End Select
 
         ' A new reply is returned, so the diarise reply is not passed on once diarising succeeds.

@@ -82,7 +82,7 @@ Partial Public Class TuitionApplicantViewModel
         End If
 
         ' Set date to before the course finished
-        ActivityPlanYearViewModel.SelectedWeekStart = New ActivityPlanYearViewModel.WeekStartViewModel(0, ActivityPlanViewModel.EndDate.Value.AddDays(-7.0))
+        ActivityPlanYearViewModel.SelectedWeekStart = New ActivityPlanYearViewModel.WeekStartViewModel(0, ActivityPlanViewModel.EndDate.Value.AddDays(-7.0), 0)
 
         ActivityPlanYearViewModel.DiariseFromAcademicYearTerm = Nothing
         ' This must stay after the week start is worked out, because that line reads EndDate.Value

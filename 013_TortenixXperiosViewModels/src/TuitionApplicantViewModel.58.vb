@@ -43,7 +43,7 @@ Partial Public Class TuitionApplicantViewModel
 
     ' Each entry is loaded first because MarkAsDeleted acts on its ItemModel.
     For Each oDiary In Me.ParentCollection.DiaryViewModelCollection.VmList.
-      Where(Function(dt As DiaryViewModel) dt.DiaryDate >= Me.ActivityPlanViewModel.StartDate)
+      Where(Function(dt As DiaryViewModel) dt.StartDateTime >= Me.ActivityPlanViewModel.StartDate)
       Dim result = Await oDiary.EnsureItemLoadedAsync
       oDiary.ItemModel.MarkAsDeleted()
     Next
@@ -128,42 +128,42 @@ Partial Public Class TuitionApplicantViewModel
       Case 0
         Me.ActivityPlanYearViewModel.Term1Sessions =
           Me.ParentCollection.DiaryViewModelCollection.VmList.
-                     Where(Function(dt As DiaryViewModel) dt.DiaryDate >= Me.ActivityPlanViewModel.StartDate).
+                     Where(Function(dt As DiaryViewModel) dt.StartDateTime >= Me.ActivityPlanViewModel.StartDate).
                      Count
       Case 1
         Me.ActivityPlanYearViewModel.Term1Sessions =
           Me.ParentCollection.DiaryViewModelCollection.VmList.
-                     Where(Function(dt As DiaryViewModel) dt.DiaryDate >=
+                     Where(Function(dt As DiaryViewModel) dt.StartDateTime >=
                                    Me.ActivityPlanYearViewModel.LKAcademicYearTerm1ViewModel.FromDate).
                      Count
       Case 2
         Me.ActivityPlanYearViewModel.Term2Sessions =
           Me.ParentCollection.DiaryViewModelCollection.VmList.
-                     Where(Function(dt As DiaryViewModel) dt.DiaryDate >=
+                     Where(Function(dt As DiaryViewModel) dt.StartDateTime >=
                                    Me.ActivityPlanYearViewModel.LKAcademicYearTerm2ViewModel.FromDate).
                      Count
       Case 3
         Me.ActivityPlanYearViewModel.Term3Sessions =
           Me.ParentCollection.DiaryViewModelCollection.VmList.
-                     Where(Function(dt As DiaryViewModel) dt.DiaryDate >=
+                     Where(Function(dt As DiaryViewModel) dt.StartDateTime >=
                                    Me.ActivityPlanYearViewModel.LKAcademicYearTerm3ViewModel.FromDate).
                      Count
       Case 4
         Me.ActivityPlanYearViewModel.Term4Sessions =
           Me.ParentCollection.DiaryViewModelCollection.VmList.
-                     Where(Function(dt As DiaryViewModel) dt.DiaryDate >=
+                     Where(Function(dt As DiaryViewModel) dt.StartDateTime >=
                                    Me.ActivityPlanYearViewModel.LKAcademicYearTerm4ViewModel.FromDate).
                      Count
       Case 5
         Me.ActivityPlanYearViewModel.Term5Sessions =
           Me.ParentCollection.DiaryViewModelCollection.VmList.
-                     Where(Function(dt As DiaryViewModel) dt.DiaryDate >=
+                     Where(Function(dt As DiaryViewModel) dt.StartDateTime >=
                                    Me.ActivityPlanYearViewModel.LKAcademicYearTerm5ViewModel.FromDate).
                      Count
       Case 6
         Me.ActivityPlanYearViewModel.Term6Sessions =
           Me.ParentCollection.DiaryViewModelCollection.VmList.
-                     Where(Function(dt As DiaryViewModel) dt.DiaryDate >=
+                     Where(Function(dt As DiaryViewModel) dt.StartDateTime >=
                                    Me.ActivityPlanYearViewModel.LKAcademicYearTerm6ViewModel.FromDate).
                      Count
     End Select

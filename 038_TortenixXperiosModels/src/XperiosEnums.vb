@@ -150,6 +150,7 @@ Public Class XperiosEnums
 		' The view models name the categories without the prefix, as ContactModel.ContactCategoryEnum does
 		' (ParentGuardian and XperiosTeacher take its values).
 		None = ContactCategoryContact
+		Undefined = ContactCategoryContact
 		User = ContactCategoryUser
 		Debtor = ContactCategoryDebtor
 		Creditor = ContactCategoryCreditor

@@ -12,7 +12,7 @@ Imports System.Timers
 ''' and its commands, tabs, expanding and adding records, and messages from other windows. Derived
 ''' classes provide loading, saving and lookups through the MustOverride members.
 ''' </summary>
-Public MustInherit Class RecordCardBaseViewModel(Of T As IRecordCardBaseModel)
+Partial Public MustInherit Class RecordCardBaseViewModel(Of T As IRecordCardBaseModel)
     Inherits UpdateableViewModel
     Implements IRecordCardBaseViewModel
     Implements IDragAndDropCollectionViewModel
@@ -763,8 +763,9 @@ Public MustInherit Class RecordCardBaseViewModel(Of T As IRecordCardBaseModel)
         Return GetItemAsync(IncludeDependantsMask)
     End Function
 
+    ' Cards add their image managers before they call this, so their images load with the record.
     Public Overrides Function InitialiseDataloadAsync() As Task(Of ServerReplyContext)
-        Return Task.FromResult(New ServerReplyContext)
+        Return InitialiseImagesAsync()
     End Function
 
     Public Overridable Function GetBusyContent() As Object

@@ -17,7 +17,7 @@ Partial Public Class ContactViewModel
     Public Overrides Async Function AfterUpdateUserCode() As Task(Of ServerReplyContext)
 
         'Call the ServerReplyContext code anyway, so that we see the result in UI
-        Dim ServerReplyContext = Await CallAfterUpdateUserCode()
+        Dim ServerReplyContext = Await MyBase.AfterUpdateUserCode()
 
         If Me.UserViewModel IsNot Nothing Then
 
@@ -155,7 +155,7 @@ Partial Public Class ContactViewModel
     ''' </summary>
     Public Overrides Async Sub AfterGetItem()
 
-        CallAfterGetItem()
+        MyBase.AfterGetItem()
 
         'Ensure we set the correct TabIndex for display (if set to the Details tab (0))
         If Me.SelectedTabIndex > 0 Then

@@ -350,4 +350,18 @@ DoTab:
 
   End Function
 
+  ''' <summary>
+  ''' The contact picked in the lookup while associating fills the side of the new association
+  ''' that is not this contact; AddAssociation then adds it.
+  ''' </summary>
+  Private Sub AssociateContact(LKContact As LKContactViewModel)
+    If ContactAssociationViewModel Is Nothing OrElse LKContact Is Nothing Then Exit Sub
+    If ContactAssociationViewModel.ChildContactID = ID Then
+      ContactAssociationViewModel.ContactID = LKContact.ID
+    Else
+      ContactAssociationViewModel.ChildContactID = LKContact.ID
+    End If
+    RefreshToolBar()
+  End Sub
+
 End Class

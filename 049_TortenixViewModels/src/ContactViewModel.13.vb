@@ -14,7 +14,7 @@ Partial Public Class ContactViewModel
     ''' </summary>
     Public Overrides Async Sub TabIndexChanged(TabIndex As Integer)
 
-        LoadTabData(TabIndex)
+        SelectedTabIndex = TabIndex
 
         ' The menu is hidden on every tab change, and only tab 9 turns it back on.
         ZendevioAccessViewModel.DisplayMenu = False

@@ -142,4 +142,24 @@ Partial Public Class ContactViewModel
 
 #End Region
 
+    ''' <summary>
+    ''' A chosen association row opens the contact on its other side in a record card window of
+    ''' its own.
+    ''' </summary>
+    Private Async Sub DisplayRelatedContact(Association As ContactAssociationViewModel)
+        If Association Is Nothing Then Exit Sub
+        Dim RelatedID As Guid = If(Association.ContactID = ID, Association.ChildContactID, Association.ContactID)
+        If RelatedID = Guid.Empty Then Exit Sub
+        Dim Related As New ContactViewModel
+        Dim Reply As ServerReplyContext = Await Related.GetItemAsync(RelatedID)
+        If Not Reply.Success Then
+            DisplayErrorMessage("Display Related Contact", Reply.ErrorContext, Nothing)
+            Exit Sub
+        End If
+        Dim ViewLoader As IViewLoader = Bootstrapper.Resolve(GetType(IViewLoader))
+        Dim Container As New SingleDisplayContainerViewModel With {.DisplayPanelCollectionViewModel = New DisplayPanelCollectionViewModel}
+        Container.DisplayPanelCollectionViewModel.AddPanel(ViewLoader.GetMenuItemRecordCardView("Contact"), Related)
+        ViewLoader.DisplayRecordCardWindow("Contact", Container)
+    End Sub
+
 End Class

@@ -157,7 +157,7 @@ Partial Public Class ContactViewModel
                     Else
                         'Update the Lookup Model and View Model
                         Dim oldLKContactViewModel = (From LKViewModel As LKContactViewModel In LKContactViewModelCollection.vmLK
-                                                     Where LKViewModel.ContactID = ContactID).FirstOrDefault()
+                                                     Where LKViewModel.ID = ContactID).FirstOrDefault()
                         ' If no open entry has this ContactID, the list is left unchanged.
                         If oldLKContactViewModel IsNot Nothing Then
                             oldLKContactViewModel.LKContactModel = newLKContactModel
@@ -172,7 +172,7 @@ Partial Public Class ContactViewModel
             If LKContactViewModelCollection IsNot Nothing Then
                 ' The entry is removed from the open list before the delete is synced.
                 oldLKContactViewModel = (From LKViewModel As LKContactViewModel In LKContactViewModelCollection.vmLK
-                                         Where LKViewModel.ContactID = ContactID).FirstOrDefault
+                                         Where LKViewModel.ID = ContactID).FirstOrDefault
                 oldLKContactModel = oldLKContactViewModel.LKContactModel
                 LKContactViewModelCollection.vmLK.Remove(oldLKContactViewModel)
             End If

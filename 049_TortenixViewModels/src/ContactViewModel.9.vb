@@ -21,7 +21,7 @@ Partial Public Class ContactViewModel
 
     Dim listName As vmContactListLookupEnum = ListLookup
     Select Case listName
-      Case vmContactListLookupEnum.vmContactTagListLookup
+      Case vmContactListLookupEnum.ContactTag
         ' The lookup loads only once. After a failed load it stays Nothing, so the next call tries
         ' again.
         If Me.ContactTagLK Is Nothing Then
@@ -65,6 +65,18 @@ Partial Public Class ContactViewModel
   End Sub
 
   ''' <summary>
+  ''' Whether the Contact Associations card is shown expanded.
+  ''' </summary>
+  Public Property ContactAssociations_Expanded As Boolean
+    Get
+      Return m_ContactAssociations_Expanded
+    End Get
+    Set(value As Boolean)
+      If ChangePropertyValue(m_ContactAssociations_Expanded, value) Then RaisePropertyChanged(NameOf(ContactAssociations_Expanded))
+    End Set
+  End Property
+
+  ''' <summary>
   ''' Expands the Contact Associations card and loads the activities for the selected Contact
   ''' </summary>
   ''' <param name="InternetConnection">Unused</param>
@@ -77,13 +89,15 @@ Partial Public Class ContactViewModel
 
       ' A new collection on each expand replaces any activities loaded earlier.
       Me.Activity_SelectByContactIDViewModelCollection = New Activity_SelectByContactIDViewModelCollection
-      Me.ReplyContext = Await Me.Activity_SelectByContactIDViewModelCollection.SelectLookupActivityAsync(Me.Id, Guid.Empty)
+      Dim ReplyContext = Await Me.Activity_SelectByContactIDViewModelCollection.SelectLookupActivityAsync(Me.Id, Guid.Empty)
 
-      Return Me.ReplyContext.ToServerReplyContext()
+      Return ReplyContext.ToServerReplyContext()
 
     Catch ex As Exception
       ' Errors come back as a failed reply rather than being thrown.
-      Return New ServerReplyContext(ex.ToString) With {.CodeHelp = System.Reflection.MethodBase.GetCurrentMethod.ToString}
+      Dim ErrorReply As New ServerReplyContext
+      ErrorReply.SetError("Record Expanded", ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
+      Return ErrorReply
     End Try
 
   End Function

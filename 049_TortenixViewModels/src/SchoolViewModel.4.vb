@@ -64,7 +64,7 @@ Partial Public Class SchoolViewModel
     ''' The caller cannot await this Async Sub, so it returns before loading finishes.
     ''' </summary>
     Public Overrides Async Sub TabIndexChanged(TabIndex As Integer)
-        Me.SetSelectedTabIndex(TabIndex)
+        Me.SelectedTabIndex = TabIndex
         Select Case TabIndex
             ' Schedule and diary share one flag, so whichever opens first loads for both.
             Case TabIndexEnum.tabSchedule

@@ -42,6 +42,17 @@ Public Class ZendevioEnums
         core = IncludeADData
         ProfileForAdminFunction = IncludeADData
         Minimal = ADData
+        ' More V5 spellings: the full read of a contact (Msg_ZendevioContactRead_All,
+        ' ReadZendevioContact); the directory profile, which carries the account's state
+        ' (Active); the profile with its stored data, which holds the rights (CurrentPermissions);
+        ' the directory or the stored data alone (LiveUsersOnly, DataOnly); no extra read (None).
+        Msg_ZendevioContactRead_All = All
+        ReadZendevioContact = All
+        Active = IncludeADData
+        CurrentPermissions = IncludeADandSQLData
+        LiveUsersOnly = ADData
+        DataOnly = SQLData
+        None = AcquireToken
     End Enum
 
     Public Enum GlobalSearchModelItemTypeEnum
