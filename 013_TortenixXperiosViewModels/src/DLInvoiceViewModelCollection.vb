@@ -411,8 +411,8 @@ Public Class DLInvoiceViewModelCollection
       Await NewVM.InitialiseDataloadAsync()
 
       ' DLInvoiceDependantsFlag is a bit mask. Invoice lines are loaded only when the
-      ' DLInvoiceLineList bit is set, e.g. a flag with only other bits set loads the header alone.
-      If (DLInvoiceDependantsFlag And DLInvoiceDependantEnum.DLInvoiceLineList) <> 0 Then
+      ' DLInvoiceLineModel bit is set, e.g. a flag with only other bits set loads the header alone.
+      If (DLInvoiceDependantsFlag And DLInvoiceDependantEnum.DLInvoiceLineModel) <> 0 Then
         Await NewVM.DLInvoiceLineViewModelCollection.LoadDependantListAsync(ServerReply.Model.DLInvoiceLineModels)
       End If
 

@@ -772,12 +772,10 @@ Partial Public Class DLRefundViewModel
     End Sub
 
     ''' <summary>
-    ''' Loading is restricted to DLREFUND ledger entries, so other entry types are not loaded into
-    ''' this view model.
+    ''' The refund is fetched only when no item model is held yet.
     ''' </summary>
     Public Overrides Async Function EnsureLedgerItemLoadedAsync() As Task(Of ServerReplyContext)
-        If ItemModel Is Nothing Then Return Await GetItemAsync()
-        Return New ServerReplyContext
+        Return Await EnsureItemLoadedAsync()
     End Function
 
     ''' <summary>
@@ -791,8 +789,8 @@ Partial Public Class DLRefundViewModel
     End Function
 
     ''' <summary>
-    ''' No command is handled here. Every Param, including the toolbar keys, falls to Case Else and
-    ''' gets a reply from GetCommandReply(False).
+    ''' Every Param, including the toolbar keys, goes to the refund's standard command processing
+    ''' (ProcessCommandAsync(Me, Param)), which handles Reject, Authorise and Accept.
     ''' </summary>
     Public Overrides Async Function ProcessCommandAsync(ByVal Param As Object) As Task(Of CommandReplyContext)
 

@@ -119,7 +119,7 @@ Partial Public Class HireViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Core.ModelState.Create, Core.ModelState.Edit, Core.ModelState.Read
+                        Case TortenixCoreEnums.ViewModeEnum.Create, TortenixCoreEnums.ViewModeEnum.Edit, TortenixCoreEnums.ViewModeEnum.View
 
                             ' A calculation description that is Nothing or empty hides the field
                             ' in Create, Edit and Read. Any other view mode shows it.

@@ -514,7 +514,6 @@ Public Class HireManagerViewModel
   ''' <returns></returns>
   Public Async Function LoadDebtorActivityAsync() As Task(Of ServerReplyContext)
 
-    Dim sbpParams As SPB_SelectPupilActivityForHire
 
     Dim srcReplyContext As ServerReplyContext
 

@@ -40,7 +40,7 @@ Partial Public Class HireViewModel
         Get
             If Bootstrapper.IsDesignMode Then Return False
             ' With no academic year this returns False.
-            Return AcademicYear_AcademicYearLK?.OpenPupilProgression
+            Return AcademicYear_AcademicYearLK?.OpenProgression
         End Get
     End Property
 

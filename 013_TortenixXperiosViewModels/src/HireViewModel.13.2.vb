@@ -26,7 +26,7 @@ Partial Public Class HireViewModel
         Case Core.TortenixCoreEnums.CheckVisibilityEnum.Hide : Return False
         Case Core.TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
         Case Else
-          If ViewMode = TortenixCRUDViewEnum.Insert Then
+          If ViewMode = TortenixCoreEnums.ViewModeEnum.Insert Then
             ' Exact comparison with zero, so any nonzero amount, negative included, keeps the
             ' field visible.
             If TransferedFrom_SiblingDiscountValue = 0.00 Then Return False Else Return True

@@ -300,12 +300,12 @@ Partial Public Class HireViewModel
                     ' different ID, a background load is started and the old line is returned
                     ' straight away, so the Term6 fields below can show the previous line's
                     ' values until that load completes.
-                    If m_Term6InvoiceLineID_DLInvoiceLineLK.ID <> Term6InvoiceLineID Then Call Task.Run(Async Function() Await Term6InvoiceLineID_DLInvoiceLineLKLoadAsync())
+                    If m_Term6InvoiceLineID_DLInvoiceLineLK.ID <> Term6InvoiceLineID Then Call Task.Run(Function() EnsureTerm6InvoiceLineID_DLInvoiceLineLKLoadedAsync())
                 Else
                     ' When there is an ID but nothing is cached yet, this returns Nothing
                     ' while the load runs in the background. Readers that need real values
                     ' should await EnsureTerm6InvoiceLineID_DLInvoiceLineLKLoadedAsync first.
-                    Call Task.Run(Async Function() Await Term6InvoiceLineID_DLInvoiceLineLKLoadAsync())
+                    Call Task.Run(Function() EnsureTerm6InvoiceLineID_DLInvoiceLineLKLoadedAsync())
                 End If
             Else
                 ' With no ID, the cached line is dropped, so every Term6 field below reads

@@ -73,7 +73,7 @@ Partial Public Class HireViewModel
 
         ' If the ID and the FK value are not the same then null the viewmodel so it can be loaded again
         If m_TransferedFrom_HireLK Is Nothing OrElse (m_TransferedFrom_HireLK.ID <> TransferedFrom) Then
-          TransferedFrom_HireLK_Loader()
+          Call Task.Run(Function() OnTransferedFromChanged())
         End If
       End If
 

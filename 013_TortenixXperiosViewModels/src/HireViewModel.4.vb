@@ -478,7 +478,7 @@ Partial Public Class HireViewModel
             If (ChangePropertyValue(Of Guid?)(ItemModel.Term1InvoiceLineID, value, NameOf(Term1InvoiceLineID))) Then ' Update underlying Data Model Value
                 RaisePropertyChanged(NameOf(Term1InvoiceLineID))
                 RaisePropertyChanged(NameOf(Term1InvoiceLineID_Visible))
-                RaisePropertyChanged(NameOf(Term1InvoiceLineID_Term1InvoiceLineIDLK))
+                RaisePropertyChanged(NameOf(Term1InvoiceLineID_DLInvoiceLineLK))
             End If
             ItemModel.MarkAsModified()
             If (Attached) Then ParentCollection.Modified = True
@@ -523,7 +523,7 @@ Partial Public Class HireViewModel
             If (ChangePropertyValue(Of Guid?)(ItemModel.Term2InvoiceLineID, value, NameOf(Term2InvoiceLineID))) Then ' Update underlying Data Model Value
                 RaisePropertyChanged(NameOf(Term2InvoiceLineID))
                 RaisePropertyChanged(NameOf(Term2InvoiceLineID_Visible))
-                RaisePropertyChanged(NameOf(Term2InvoiceLineID_Term2InvoiceLineIDLK))
+                RaisePropertyChanged(NameOf(Term2InvoiceLineID_DLInvoiceLineLK))
             End If
             ItemModel.MarkAsModified()
             If (Attached) Then ParentCollection.Modified = True
@@ -568,7 +568,7 @@ Partial Public Class HireViewModel
             If (ChangePropertyValue(Of Guid?)(ItemModel.Term3InvoiceLineID, value, NameOf(Term3InvoiceLineID))) Then ' Update underlying Data Model Value
                 RaisePropertyChanged(NameOf(Term3InvoiceLineID))
                 RaisePropertyChanged(NameOf(Term3InvoiceLineID_Visible))
-                RaisePropertyChanged(NameOf(Term3InvoiceLineID_Term3InvoiceLineIDLK))
+                RaisePropertyChanged(NameOf(Term3InvoiceLineID_DLInvoiceLineLK))
             End If
             ItemModel.MarkAsModified()
             If (Attached) Then ParentCollection.Modified = True

@@ -386,7 +386,7 @@ Partial Public Class HireViewModel
                 Dim oldvalue As Decimal = ItemModel.DiscountCodeAmt
                 If ChangePropertyValue(ItemModel.DiscountCodeAmt, value, NameOf(DiscountCodeAmt)) Then
                     RaisePropertyChanged(NameOf(DiscountCodeAmt))
-                    RaisePropertyChanged(NameOf(DiscountCodeAmt_Formatted))
+                    RaisePropertyChanged("DiscountCodeAmt_Formatted")
                 End If
                 ItemModel.MarkAsModified()
                 If Attached = True Then DirectCast(ParentCollection, ListBaseViewModelCollection(Of IPupilActivityViewModel)).Modified = True
@@ -434,7 +434,7 @@ Partial Public Class HireViewModel
                     ' DiscountCodeID_Visible and DiscountCodeID_DiscountCodeIDLK are re-raised
                     ' with the ID so that bindings on them re-read their values.
                     RaisePropertyChanged(NameOf(DiscountCodeID_Visible))
-                    RaisePropertyChanged(NameOf(DiscountCodeID_DiscountCodeIDLK))
+                    RaisePropertyChanged(NameOf(DiscountCodeID_DiscountCodeLK))
                 End If
                 ItemModel.MarkAsModified()
                 If Attached = True Then DirectCast(ParentCollection, ListBaseViewModelCollection(Of IPupilActivityViewModel)).Modified = True

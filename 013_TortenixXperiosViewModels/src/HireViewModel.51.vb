@@ -12,7 +12,7 @@ Partial Public Class HireViewModel
     Public ReadOnly Property ServiceType_ProgressPupils As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return False
-            Return Me.ServiceType_ServiceTypeLK?.ProgressPupils
+            Return Me.ServiceType_ServiceTypeLK?.ProgressActivities
         End Get
     End Property
     Public ReadOnly Property ServiceType_ProgressPupils_Label As String
@@ -48,7 +48,7 @@ Partial Public Class HireViewModel
     Public ReadOnly Property ServiceType_ProgressPupilsAutomatically As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return False
-            Return Me.ServiceType_ServiceTypeLK?.ProgressPupilsAutomatically
+            Return Me.ServiceType_ServiceTypeLK?.ProgressActivitiesAutomatically
         End Get
     End Property
     Public ReadOnly Property ServiceType_ProgressPupilsAutomatically_Label As String
@@ -85,7 +85,7 @@ Partial Public Class HireViewModel
         Get
             ' In design mode the period is fixed at 1 and the lookup is not read.
             If Bootstrapper.IsDesignMode Then Return 1
-            Return Me.ServiceType_ServiceTypeLK?.ProgressPupilsReminderPeriod
+            Return Me.ServiceType_ServiceTypeLK?.ProgressActivitiesReminderPeriod
         End Get
     End Property
     Public ReadOnly Property ServiceType_ProgressPupilsReminderPeriod_Label As String
@@ -125,7 +125,7 @@ Partial Public Class HireViewModel
             ' In design mode the time limit is fixed at 1. As a Byte, the value is limited to 0 to
             ' 255.
             If Bootstrapper.IsDesignMode Then Return 1
-            Return Me.ServiceType_ServiceTypeLK?.ProgressPupilsTimeLimit
+            Return Me.ServiceType_ServiceTypeLK?.ProgressActivitiesTimeLimit
         End Get
     End Property
     Public ReadOnly Property ServiceType_ProgressPupilsTimeLimit_Label As String
@@ -200,7 +200,7 @@ Partial Public Class HireViewModel
     Public ReadOnly Property ServiceType_ProgressPupilsDiscountsReApply As Boolean
         Get
             If Bootstrapper.IsDesignMode Then Return False
-            Return Me.ServiceType_ServiceTypeLK?.ProgressPupilsDiscountsReApply
+            Return Me.ServiceType_ServiceTypeLK?.ProgressActivitiesDiscountsReApply
         End Get
     End Property
     Public ReadOnly Property ServiceType_ProgressPupilsDiscountsReApply_Label As String

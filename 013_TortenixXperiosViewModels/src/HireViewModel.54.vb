@@ -36,6 +36,12 @@ Partial Public Class HireViewModel
 
     End Sub
 
+    ' The journal is keyed on Booker, falling back to Debtor and then PupilID, as for the other
+    ' pupil activities.
+    Private Async Function LoadContactActivityJournalAsync() As Task
+        Await Me.ProcessLoadJournalAsync(If(Me.Booker, If(Me.Debtor, Me.PupilID)).Value)
+    End Function
+
 
 
     Public Overrides Function UserGetFormattedValue(propertyName As String, ByRef FormattedValue As String) As Boolean
@@ -129,7 +135,7 @@ Partial Public Class HireViewModel
                         DisplayMessage("ValidateAsync Start Date", "You have selected an Academic Year yet to be defined")
                         ' Puts the previous start date back, so no start date without a defined
                         ' academic year is kept.
-                        StartDate = CType(OldValue, DateTime?)
+                        StartDate = CType(CObj(OldValue), DateTime?)
                     Else
                         AcademicYear = LKYear.ID
                     End If

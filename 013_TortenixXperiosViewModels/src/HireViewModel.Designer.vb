@@ -131,7 +131,7 @@ Partial Public Class HireViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Tortenix.Xperios.Core.Enums.Classes.ViewModelViewModeEnum.insert
+                        Case TortenixCoreEnums.ViewModeEnum.Insert
                             If Me.Term3InvoiceLineID_CalculationDsc = "" Then
                                 Return False
                             End If

@@ -42,7 +42,7 @@ Partial Public Class HireViewModelCollection
             Me.ResourceAssignmentViewModelCollection.RefreshCollectionList(DataEnums.SetCurrentRecordEnum.Same)
         End If
 
-        Return Await Me.CurrentListViewModelChangedSharedAsync(Value)
+        Return Await MyBase.CurrentListViewModelChangedAsync(Value)
 
     End Function
 

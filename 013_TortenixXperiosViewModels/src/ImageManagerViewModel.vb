@@ -14,6 +14,7 @@ Imports System.Data.SqlTypes
 
 Public Class ImageManagerViewModel
     Inherits DialogViewModel
+    Implements IImageManagerViewModel
 
 
     Private ReadOnly options As New JsonSerializerOptions With {
@@ -28,7 +29,7 @@ Public Class ImageManagerViewModel
     End Sub
 
     Private m_DefaultImageType As DefaultImageModel.DefaultImageTypeEnum = DefaultImageModel.DefaultImageTypeEnum.GroupImage
-    Public Property DefaultImageType As DefaultImageModel.DefaultImageTypeEnum
+    Public Property DefaultImageType As DefaultImageModel.DefaultImageTypeEnum Implements IImageManagerViewModel.DefaultImageType
         Get
             Return m_DefaultImageType
         End Get
@@ -58,7 +59,7 @@ Public Class ImageManagerViewModel
     End Property
 
     Private m_ShowImage As Boolean = True
-    Public Property ShowImage As Boolean
+    Public Property ShowImage As Boolean Implements IImageManagerViewModel.ShowImage
         Get
             Return m_ShowImage
         End Get
@@ -76,7 +77,7 @@ Public Class ImageManagerViewModel
     End Property
 
     Private m_ImageSearchText As String = ""
-    Public Property ImageSearchText As String
+    Public Property ImageSearchText As String Implements IImageManagerViewModel.ImageSearchText
         Get
             Return m_ImageSearchText
         End Get
@@ -104,7 +105,7 @@ Public Class ImageManagerViewModel
 
 
     Private m_ImageFolder As String = "Media"
-    Public Property ImageFolder As String
+    Public Property ImageFolder As String Implements IImageManagerViewModel.ImageFolder
         Get
             Return m_ImageFolder
         End Get
@@ -116,16 +117,16 @@ Public Class ImageManagerViewModel
     End Property
 
 
-    Public Property ImageName As String = ""
+    Public Property ImageName As String = "" Implements IImageManagerViewModel.ImageName
 
-    Public Property ImageRatioWidth As Integer = 3
+    Public Property ImageRatioWidth As Integer = 3 Implements IImageManagerViewModel.ImageRatioWidth
 
-    Public Property ImageRatioHeight As Integer = 2
+    Public Property ImageRatioHeight As Integer = 2 Implements IImageManagerViewModel.ImageRatioHeight
 
-    Public Property ImageMaxWidth As Integer = 600
+    Public Property ImageMaxWidth As Integer = 600 Implements IImageManagerViewModel.ImageMaxWidth
 
     Private m_ImageData As Byte()
-    Public Property ImageData As Byte()
+    Public Property ImageData As Byte() Implements IImageManagerViewModel.ImageData
         Get
             Return m_ImageData
         End Get
@@ -574,7 +575,7 @@ Do not include any other text outside the JSON."
         Return Await MyBase.ProcessCommandAsync(Param)
     End Function
 
-    Public Async Function GetImageDataAsync() As Task
+    Public Async Function GetImageDataAsync() As Task Implements IImageManagerViewModel.GetImageDataAsync
         Try
             Dim Result = Await New AzureBlobManagerProxy().ReadByteArrayAsync(AzureStoreAccountEnum.xperiosstorage, CurrentCustomerModel.CustomerNo, Me.ImageFolder, Me.ImageName)
             If Result.Success Then

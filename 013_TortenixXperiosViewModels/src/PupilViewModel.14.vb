@@ -240,7 +240,7 @@ Partial Public Class PupilViewModel
         Return True
     End Function
 
-    Public Overrides Function GetAvailableLK(Of ListType As {ILKBaseViewModel, New})() As IEnumerable(Of ListType)
+    Public Overrides Function GetAvailableLK(Of ListType As ILKBaseViewModel)() As IEnumerable(Of ListType)
         Return Nothing
     End Function
 
@@ -384,6 +384,8 @@ Partial Public Class PupilViewModel
 
 
     Public Overrides Function AfterGetItemAsync() As Task(Of ServerReplyContext)
+        ' Item (re)loaded: the toolbar is rebuilt for the refreshed record.
+        RefreshToolbar()
         Return MyBase.AfterGetItemAsync
     End Function
 
@@ -394,33 +396,18 @@ Partial Public Class PupilViewModel
 #End Region
 
 #Region "CRUD behaviours"
-    Public Function AfterSaveItemAsync() As Task(Of ServerReplyContext)
-        ' Once the contact has saved, the flyin panel closes, the mode returns to MaintainPupil
+    Public Overrides Function AfterUpdateUserCodeAsync() As Task(Of ServerReplyContext)
+        ' Once the record has saved, the flyin panel closes, the mode returns to MaintainPupil
         ' and the toolbar is rebuilt to match the new mode.
-        AddHandler ContactViewModel.AfterSave, Sub()
-                                                   DisplayContainerViewModel.FlyinPanelShow = False
+        DisplayContainerViewModel.FlyinPanelShow = False
 
-                                                   'Clear down the contact View Model
-                                                   ViewModelMode = PupilViewModel.ViewModelModeEnum.MaintainPupil
+        'Clear down the contact View Model
+        ViewModelMode = PupilViewModel.ViewModelModeEnum.MaintainPupil
 
-                                                   ToolbarCoordinator.RefreshToolbarOnce()
-                                               End Sub
-        Return MyBase.AfterSaveItemAsync()
+        ToolbarCoordinator.RefreshToolbarOnce()
+        Return MyBase.AfterUpdateUserCodeAsync()
     End Function
 
-    'New Item cancelled and returned to ViewMode
-    Public Function AfterCancelNewItemAsync() As Task
-        ' The toolbar is refreshed after the contact's cancel, so the buttons reflect the state
-        ' after cancelling.
-        AddHandler ContactViewModel.AfterCancel, Sub() RefreshToolbar()
-        Return MyBase.AfterCancelNewItemAsync()
-    End Function
-
-    'Item refreshed
-    Public Function AfterRefreshItemAsync() As Task(Of ServerReplyContext)
-        AddHandler ContactViewModel.AfterRefresh, Sub() RefreshToolbar()
-        Return MyBase.AfterRefreshItemAsync
-    End Function
 
 
     Public Overrides Async Function ProcessCommandAsync(Param As Object) As Task(Of CommandReplyContext)

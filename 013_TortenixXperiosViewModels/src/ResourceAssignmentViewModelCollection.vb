@@ -738,5 +738,25 @@ Public Class ResourceAssignmentViewModelCollection
 		Return reply
 	End Function
 
+	''' <summary>
+	''' Assigns the resource to the hire: assigned now, and provided now when MarkAsProvided. The
+	''' new assignment joins the list as the current record and is saved with the collection.
+	''' </summary>
+	Public Async Function AddResourceAssignmentAsync(ResourceViewModel As ResourceViewModel, HireViewModel As HireViewModel, MarkAsProvided As Boolean, DateReturnDue As Date?) As Task
+		Dim Model As New ResourceAssignmentModel With {.ResourceID = ResourceViewModel.ResourceID, .HireID = HireViewModel.HireID, .ContactID = HireViewModel.PupilID, .DateReturnDue = DateReturnDue}
+		If MarkAsProvided Then
+			Model.DateProvided = Now
+		End If
+		Dim LKObj As New LKResourceAssignmentViewModel With {
+		.LKResourceAssignmentModel = New LKResourceAssignmentModel With {.ResourceAssignment = Model.ResourceAssignment, .DateAssigned = Model.DateAssigned, .DateProvided = Model.DateProvided, .DateReturnDue = Model.DateReturnDue,
+		.HireID = Model.HireID, .PupilID = Model.ContactID, .ResourceID = Model.ResourceID, .ResourceDsc = ResourceViewModel.ResourceDsc, .RefID = ResourceViewModel.RefID,
+		.ResourceCategoryType = ResourceViewModel.ResourceCategoryType, .ResourceGroupDsc = ResourceViewModel.ResourceGroup_ResourceGroupDsc}}
+		Dim NewItem As New ResourceAssignmentViewModel(Me, True, Model, LKObj)
+		Await NewItem.LoadLookupsAsync()
+		RefreshCollectionList(SetCurrentRecordEnum.First)
+		CurrentListViewModel = NewItem
+		RaisePropertyChanged(NameOf(AssignmentsVisible))
+	End Function
+
 
 End Class

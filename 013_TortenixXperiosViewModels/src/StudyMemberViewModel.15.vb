@@ -46,49 +46,21 @@ Partial Public Class StudyMemberViewModel
 #End Region
 
 #Region "Load master data code"
-    ''' <summary>
-    ''' Matches the NotifyTo handler shape; the observer argument is not used.
-    ''' </summary>
-    Private Async Sub EnsurePupilID_PupilLKLoadedAsync(ByVal ob As ModelObserver(Of LookupModel, LookupModel))
-
-        Await EnsurePupilID_PupilLKLoadedAsync()
-
-    End Sub
-    Private Async Sub EnsurePreviousStudyMember_StudyMemberLKLoadedAsync(ByVal ob As ModelObserver(Of LookupModel, StudyMemberLK))
-
-        Await EnsurePreviousStudyMember_StudyMemberLKLoadedAsync()
-
-    End Sub
-
-    Protected Sub InitLookupObservers()
-        MyBase.InitLookupObservers()
-
-        AddHandler PupilLKModel.NotifyTo, AddressOf EnsurePupilID_PupilLKLoadedAsync
-        AddHandler PreviousStudyMemberLKModel.NotifyTo, AddressOf EnsurePreviousStudyMember_StudyMemberLKLoadedAsync
-
-    End Sub
-
-    ''' <summary>
-    ''' Matches the LoadFromModelAsync handler shape; the observer argument is not used.
-    ''' </summary>
-    Private Async Sub LoadStudyItemIDsAsync(ob As ModelObserver(Of LookupModel, StudyItemLK))
-
-        Await LoadStudyItemsAsync()
-
-    End Sub
-    Private Async Sub LoadWebLinkIDsAsync(ob As ModelObserver(Of LookupModel, WebLinkLK))
-
-        Await LoadWebLinksAsync()
-
-    End Sub
-
-    Protected Sub InitSelectorObservers()
-        MyBase.InitSelectorObservers()
-
-        AddHandler StudyItemLKModel.LoadFromModelAsync, AddressOf LoadStudyItemIDsAsync
-        AddHandler WebLinkLKModel.LoadFromModelAsync, AddressOf LoadWebLinkIDsAsync
-
-    End Sub
+    Public Async Function EnsurePupilID_PupilLKLoadedAsync() As Task
+        ' PupilID_PupilLK
+        If Not Me.m_PupilID_PupilLK Is Nothing Then
+            If Not (Me.m_PupilID_PupilLK.ID <> Me.PupilID).GetValueOrDefault() Then Exit Function
+        End If
+        Dim oResponse As ServerLKModelReplyContext(Of LKPupilModel) = Await New DataProxy.PupilProxy(Me.UseMaster, False).PupilLookupItemAsync(CType(Me.PupilID, Guid))
+        If Not oResponse.Success Then
+            Call BaseViewModel.DisplayErrorMessage("Lookup Pupil", oResponse.ErrorContext, Nothing)
+        Else
+            Me.m_PupilID_PupilLK = New LKPupilViewModel With {.LKPupilModel = oResponse.Model}
+            MyBase.RaisePropertyChanged("PupilID_PupilLK")
+            MyBase.RaisePropertyChanged("PupilID_DisplayName")
+            Me.LookupPopulated("PupilID_PupilLK")
+        End If
+    End Function
 
     Protected Async Function LoadLookupDataBoundAsync() As Task(Of Boolean)
 

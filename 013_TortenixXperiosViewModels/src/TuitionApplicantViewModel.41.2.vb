@@ -25,7 +25,7 @@ Partial Public Class TuitionApplicantViewModel
             ' before the cache matches starts another load.
             If ProgressedFrom.HasValue Then
                 If m_ProgressedFrom_TuitionApplicantLK Is Nothing OrElse m_ProgressedFrom_TuitionApplicantLK.ID <> ProgressedFrom.Value Then
-                    Task.Run(Function() EnsureProgressedFrom_TuitionApplicantLKLoadedAsync())
+                    Task.Run(Function() GetProgressedFrom_TuitionApplicantLKAsync())
                 End If
             Else
                 ' With no ProgressedFrom the cache is dropped, so a previously linked application

@@ -62,13 +62,13 @@ Partial Public Class TuitionApplicantViewModel
 
     ''' <summary>
     ''' The application this one was transferred from. Reading it never waits: a missing or stale
-    ''' lookup starts EnsureTransferedFrom_TuitionApplicantLKLoadedAsync and returns what is cached.
+    ''' lookup starts GetTransferedFrom_TuitionApplicantLKAsync (.54) and returns what is cached.
     ''' </summary>
     Public Property TransferedFrom_TuitionApplicantLK() As LKTuitionApplicantViewModel
         Get
             If TransferedFrom IsNot Nothing Then
                 If m_TransferedFrom_TuitionApplicantLK Is Nothing OrElse m_TransferedFrom_TuitionApplicantLK.ID <> TransferedFrom Then
-                    Task.Run(Function() EnsureTransferedFrom_TuitionApplicantLKLoadedAsync())
+                    Task.Run(Function() GetTransferedFrom_TuitionApplicantLKAsync())
                 End If
             Else
                 m_TransferedFrom_TuitionApplicantLK = Nothing

@@ -19,9 +19,9 @@ Public Partial Class TuitionApplicantViewModel
 
             ' Find the hire in the ParentPupilActivityViewModelCollection
             Dim parentHireViewModel As HireViewModel = Nothing
-            ' Reuses a hire view model already held by the parent collection when its HireID
-            ' matches, which avoids a server round trip.
-            parentHireViewModel = DirectCast(Me.ParentCollection.VmList.Where(Function(itm) DirectCast(itm, PupilActivityBaseViewModel).HireID = Me.HireViewModelCollection.SelectedItem.HireID).FirstOrDefault, HireViewModel)
+            ' Reuses a hire view model already held by the parent collection when its ID is this
+            ' HireID, which avoids a server round trip.
+            parentHireViewModel = TryCast(Me.ParentCollection.VmList.Where(Function(itm) CType(itm.ActivityID, Guid?) = Me.HireID).FirstOrDefault, HireViewModel)
             If parentHireViewModel IsNot Nothing Then
                 Me.HireViewModelCollection.VmList.Add(parentHireViewModel)
                 Await Me.HireViewModelCollection.SetCurrentListItemAsync(parentHireViewModel)
@@ -81,7 +81,7 @@ Public Partial Class TuitionApplicantViewModel
     ''' <summary>
     ''' Expects HireViewModelCollection to exist already; this method does not create it.
     ''' </summary>
-    Public Overrides Async Function LoadItemLookupsAsync() As Task
+    Public Async Function LoadItemLookupsAsync() As Task
         Await Me.HireViewModelCollection.LoadLookupsAsync()
 
         ' Retrieve the lookuptypes required by the activityPlans
@@ -152,27 +152,6 @@ Public Partial Class TuitionApplicantViewModel
     End Function
 
 
-    Overrides Async Function LoadActivityPlanDiaryAsync(activityPlanYearLookup As ActivityPlanYearLookupModel) As Task(Of ServerReplyContext)
-
-        ' Shares IsPupilDiaryLoaded with LoadPupilDiaryAsync, so whichever load succeeds first
-        ' stops the other from running. Unlike that method, this one expects
-        ' DiaryViewModelCollection to exist.
-        If Not Me.IsPupilDiaryLoaded Then
-
-            ' Then all entries for this tutition applicant
-            Dim diaryReplyContext = Await Me.ParentCollection.DiaryViewModelCollection.GetDiaryByActivityPlanYearLookupAsync(activityPlanYearLookup)
-
-            If diaryReplyContext.Success Then
-                Me.IsPupilDiaryLoaded = True
-                RaisePropertyChanged(NameOf(PupilDiaryViewModels))
-            Else
-                DisplayErrorMessage("Read Diary", diaryReplyContext.ErrorContext, True, Nothing)
-            End If
-            Return diaryReplyContext
-        End If
-
-        Return New ServerReplyContext()
-    End Function
 
 #End Region
 

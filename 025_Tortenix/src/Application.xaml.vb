@@ -59,6 +59,7 @@ Partial Public Class Application
         Bootstrapper.Bind(Of ISpreadsheetViewModel, SpreadsheetViewModel)()
         Bootstrapper.Bind(Of ISpreadsheetImportViewModel, SpreadsheetImportViewModel)()
         Bootstrapper.Bind(Of IExcelManager, ExcelManager)()
+        Bootstrapper.Bind(Of Func(Of IUpdateableViewModel, IImageManagerViewModel))(Function(Parent) New ImageManagerViewModel(Parent))
         Bootstrapper.Bind(Of Xperios.Core.IOAuthentication, Xperios.MSAL.OAuthentication)()
 
         If Not Bootstrapper.PlatformHelper.LoadConfig().Success Then

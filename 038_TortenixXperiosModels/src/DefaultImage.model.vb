@@ -170,6 +170,12 @@ Public Class DefaultImageModel
         ' The exam session and event screens' names for their image types.
         ExamSession = ExamSessionImage
         DefaultEventImage = EventImage
+        ' The activity, audition and group screens' names; the configuration's logos have no
+        ' default images.
+        Activities = ActivityImage
+        Audition = AuditionImage
+        Group_RU = GroupImage
+        Logo = None
     End Enum
 
 #End Region

@@ -270,7 +270,7 @@ Partial Public MustInherit Class UpdateableViewModel
         End Set
     End Property
 
-    Public Overridable Sub RefreshToolBar() Implements IUpdateableViewModel.RefreshToolBar
+    Public Overridable Sub RefreshToolBar() Implements IUpdateableViewModel.RefreshToolBar, ICommonViewModel.RefreshToolBar
         ' Local time of the most recent refresh.
         LastRefresh = Date.Now
 

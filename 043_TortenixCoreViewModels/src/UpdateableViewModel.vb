@@ -6,6 +6,9 @@ Imports Tortenix.Core
 Partial Public MustInherit Class UpdateableViewModel
   Inherits UpdateableBaseViewModel
   Implements IUpdateableViewModel
+  ' The V5 view models pass record cards and list items on as the ICommonViewModel of their
+  ' child collections.
+  Implements ICommonViewModel
 
   ''' <summary>
   ''' True when a class below BaseType overrides the method Name that takes ParameterTypes. A
@@ -29,7 +32,7 @@ Partial Public MustInherit Class UpdateableViewModel
   ''' Setting True marks an unchanged model as modified even when this flag is already True,
   ''' because that check runs before the change test below.
   ''' </summary>
-  Public Overrides Property Modified As Boolean Implements IUpdateableViewModel.Modified
+  Public Overrides Property Modified As Boolean Implements IUpdateableViewModel.Modified, ICommonViewModel.Modified
     Get
       Return m_Modified
     End Get
@@ -67,7 +70,7 @@ Partial Public MustInherit Class UpdateableViewModel
   ''' With no model attached, reads report Unchanged. The setter writes straight to the model and
   ''' needs one attached.
   ''' </summary>
-  Public Property ObjectState As DataEnums.ObjectStateEnum Implements IUpdateableViewModel.ObjectState
+  Public Property ObjectState As DataEnums.ObjectStateEnum Implements IUpdateableViewModel.ObjectState, ICommonViewModel.ObjectState
     Get
       If ItemModelBase IsNot Nothing Then
         Return ItemModelBase.ObjectState
@@ -84,7 +87,7 @@ Partial Public MustInherit Class UpdateableViewModel
   ''' Starts as "Unchanged" to match what ObjectState reports when no model is attached.
   ''' </summary>
   Private m_ObjectStateDsc As String = "Unchanged"
-  Public Property ObjectStateDsc As String
+  Public Property ObjectStateDsc As String Implements ICommonViewModel.ObjectStateDsc
     Get
       Return m_ObjectStateDsc
     End Get
@@ -97,7 +100,7 @@ Partial Public MustInherit Class UpdateableViewModel
 
   'Generic Updateable Properties
   Private m_ItemModelBase As IBaseModel
-  Public Property ItemModelBase As IBaseModel Implements IUpdateableViewModel.ItemModelBase
+  Public Property ItemModelBase As IBaseModel Implements IUpdateableViewModel.ItemModelBase, ICommonViewModel.ItemModelBase
     Get
       Return m_ItemModelBase
     End Get
@@ -176,6 +179,19 @@ Partial Public MustInherit Class UpdateableViewModel
       If ChangePropertyValue(m_ToolBarItems, value) Then
         RaisePropertyChanged(NameOf(ToolBarItems))
       End If
+    End Set
+  End Property
+
+  ''' <summary>
+  ''' The tool bar as ICommonViewModel hands it out: a copy of ToolBarItems; setting it replaces
+  ''' ToolBarItems.
+  ''' </summary>
+  Private Property ICommonViewModel_ToolBarItems As System.Collections.ObjectModel.ObservableCollection(Of ToolBarItem) Implements ICommonViewModel.ToolBarItems
+    Get
+      Return New System.Collections.ObjectModel.ObservableCollection(Of ToolBarItem)(ToolBarItems)
+    End Get
+    Set(value As System.Collections.ObjectModel.ObservableCollection(Of ToolBarItem))
+      ToolBarItems = If(value Is Nothing, Nothing, value.ToList)
     End Set
   End Property
 

@@ -355,7 +355,7 @@ Public Class ActivityLevelViewModel
                 Await dp.PupilLookupByPupilIDAsync(ID, False)
             If Reply.Success Then
                 LKViewModel = Reply.ModelList(0)
-                Call Await LoadLookups()
+                Await LoadLookups()
             End If
             Return Reply
         End Using

@@ -919,7 +919,7 @@ Public Class ActivityViewModel
                 Return Nothing
             End If
             If m_ActivityGroup_ActivityGroupLK Is Nothing OrElse m_ActivityGroup_ActivityGroupLK.ID <> ActivityGroup Then
-                For Each lkviewModel In ActivityGroupLK
+                For Each lkviewModel As LKActivityGroupViewModel In ActivityGroupLK
                     If lkviewModel.ID = ActivityGroup Then
                         m_ActivityGroup_ActivityGroupLK = lkviewModel
                         Exit For
@@ -1072,7 +1072,7 @@ Public Class ActivityViewModel
                 Return Nothing
             End If
             If m_DefaultSubject_SubjectLK Is Nothing OrElse m_DefaultSubject_SubjectLK.ID <> DefaultSubject Then
-                For Each lkviewModel In SubjectLK
+                For Each lkviewModel As LKSubjectViewModel In SubjectLK
                     If lkviewModel.ID = DefaultSubject Then
                         m_DefaultSubject_SubjectLK = lkviewModel
                         Exit For

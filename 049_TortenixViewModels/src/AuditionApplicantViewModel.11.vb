@@ -585,10 +585,10 @@ Partial Public Class AuditionApplicantViewModel
 #Region "InvoiceTransID DLInvoice"
     Public Property InvoiceTransID_DLInvoiceLK() As LKDLInvoiceViewModel
         Get
-            ' A load is requested only when an ID is set and the cache is empty or holds a
-            ' different invoice; the getter never assigns the cache itself and returns whatever it
-            ' holds now.
-            If Me.InvoiceTransID.HasValue AndAlso If(m_InvoiceTransID_DLInvoiceLK Is Nothing, True, m_InvoiceTransID_DLInvoiceLK.ID <> Me.InvoiceTransID) Then LKDLInvoiceViewModel.BGLoad(Me.InvoiceTransID, j_LoadDLInvoice)
+            ' A load is requested in the background only when an ID is set and the cache is empty
+            ' or holds a different invoice; the getter never assigns the cache itself and returns
+            ' whatever it holds now.
+            If Me.InvoiceTransID.HasValue AndAlso If(m_InvoiceTransID_DLInvoiceLK Is Nothing, True, m_InvoiceTransID_DLInvoiceLK.ID <> Me.InvoiceTransID) Then Task.Run(Function() EnsureInvoiceTransID_DLInvoiceLKLoaded())
             Return m_InvoiceTransID_DLInvoiceLK
         End Get
         Set(value As LKDLInvoiceViewModel)

@@ -74,7 +74,7 @@ Public Class AuditionItemViewModelCollection
             End If
 
             vmList.Clear()
-            Dim AuditionItemViewModel = New AuditionItemViewModel(Me) With {
+            Dim AuditionItemViewModel = New AuditionItemViewModel(Me, True) With {
                 .ItemModelBase = ServerModelReply.Model
             }
             ' Bitwise flag test: time slots load only when that bit is set in the requested
@@ -123,7 +123,7 @@ Public Class AuditionItemViewModelCollection
         If ServerReply.Success Then
             vmList.Clear()
             For Each AuditionItemModel In ServerReply.ModelList
-                Dim AuditionItemViewModel = New AuditionItemViewModel(Me) With {
+                Dim AuditionItemViewModel = New AuditionItemViewModel(Me, True) With {
                     .ItemModelBase = AuditionItemModel
                 }
 
@@ -161,7 +161,7 @@ Public Class AuditionItemViewModelCollection
     ''' ID is taken from the model's AuditionItem key, which RefreshModifiedItem matches on.
     ''' </summary>
     Public Overloads Function Add(AuditionItemModel As AuditionItemModel) As AuditionItemViewModel
-        Return New AuditionItemViewModel(Me) With {.ID = AuditionItemModel.AuditionItem _
+        Return New AuditionItemViewModel(Me, True) With {.ID = AuditionItemModel.AuditionItem _
                                                           , .ItemModelBase = AuditionItemModel}
     End Function
 

@@ -704,4 +704,19 @@ Partial Public Class CardScheduleLineViewModel
         End Get
     End Property
 
+    ''' <summary>
+    ''' Edits made on the loaded notice e-mail are passed on to this line: the line's own
+    ''' CardTransactionNoticeEmail_ value for the changed field is announced again.
+    ''' </summary>
+    Private Sub SynchCardTransactionNoticeEmailMailingValues(sender As Object, e As System.ComponentModel.PropertyChangedEventArgs)
+        RaisePropertyChanged("CardTransactionNoticeEmail_" & e.PropertyName)
+    End Sub
+
+    ''' <summary>
+    ''' As for the notice e-mail, for the first failed-payment e-mail.
+    ''' </summary>
+    Private Sub SynchCardTransaction1FailedEmailMailingValues(sender As Object, e As System.ComponentModel.PropertyChangedEventArgs)
+        RaisePropertyChanged("CardTransaction1FailedEmail_" & e.PropertyName)
+    End Sub
+
 End Class

@@ -349,12 +349,7 @@ Partial Public Class ContactActivityItemViewModel
               ' Load failures are swallowed. The cache keeps its old value, and the next read
               ' tries again.
               Try
-                Dim vm As LKContactViewModel = Await LKContactModel.GetListAsync(ContactID, FilterByEnsemble:=Bootstrapper.FilterLookupsByEnsemble)
-                ' An empty result leaves the cache unchanged, so a later read triggers a fresh
-                ' load.
-                If vm IsNot Nothing Then
-                  ContactID_ContactLK = vm
-                End If
+                Await EnsureContactID_ContactLKLoaded()
               Catch
               End Try
             End Function)

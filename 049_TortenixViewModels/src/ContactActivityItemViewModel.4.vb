@@ -42,7 +42,7 @@ Partial Public Class ContactActivityItemViewModel
         Task.Run(Async Function()
                    ' This assignment runs on a thread-pool thread, after the getter has already
                    ' returned to its caller.
-                   m_Recipient_ContactLK = Await LKContactViewModel.GetViewModelAsync([Recipient])
+                   Await EnsureRecipient_ContactLKLoaded()
                  End Function)
       End If
       Return m_Recipient_ContactLK

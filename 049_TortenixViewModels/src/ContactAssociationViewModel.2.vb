@@ -42,7 +42,7 @@ Partial Public Class ContactAssociationViewModel
                     ' returns Nothing or the previous contact. Every read while the IDs differ
                     ' starts another run. Every field getter below reads this property, so one
                     ' binding pass over the form can start several runs.
-                    System.Threading.Tasks.Task.Run(Sub() Me.LK_ContactAssociation_ContactViewModel_Bind())
+                    System.Threading.Tasks.Task.Run(Function() Me.EnsureContactID_ContactLKLoaded())
                 End If
             End If
             Return Me.m_ContactID_ContactLK

@@ -568,7 +568,7 @@ Public Class ContactConsentViewModel
           ' EnsureContactID_ContactLKLoaded raises PropertyChanged for this property and
           ' ContactID_DisplayName when the row arrives, so bound controls read it again. Each read
           ' made while the cache is stale starts another background load.
-          Task.Run(Async Function() Await EnsureContactID_ContactLKLoaded())
+          Task.Run(Function() EnsureContactID_ContactLKLoaded())
         End If
       End If
       Return m_ContactID_ContactLK

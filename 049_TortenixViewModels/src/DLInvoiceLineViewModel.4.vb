@@ -9,6 +9,14 @@ Imports Tortenix.Models
 Partial Public Class DLInvoiceLineViewModel
     Inherits ListModifyItemBaseViewModel
 
+    ''' <summary>
+    ''' What the line is shown for: entering an adjustment, or authorising one.
+    ''' </summary>
+    Public Enum UseAsEnum
+        DLAdjustmentEntry
+        DLAdjustmentAuthorise
+    End Enum
+
     Private m_UseAs As UseAsEnum = UseAsEnum.DLAdjustmentEntry
 
     Public ReadOnly Property FormWidth As Integer

@@ -606,7 +606,7 @@ Partial Public Class DLInvoiceViewModel
                     ' swallowed, so a failed load leaves the cache unchanged.
                     Dim t = Task.Run(Async Function()
                                          Try
-                                             m_Debtor_DebtorLK = Await LKDebtorViewModel.LoadLKDebtor(Debtor)
+                                             Await EnsureDebtor_DebtorLKLoaded()
                                              Me.RaisePropertyChanged("Debtor_DisplayName")
                                              Me.RaisePropertyChanged("Debtor_AccountNo")
                                              Me.RaisePropertyChanged("Debtor_AccountNo_Label")

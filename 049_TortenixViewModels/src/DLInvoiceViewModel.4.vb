@@ -674,7 +674,7 @@ Partial Public Class DLInvoiceViewModel
         Get
             ' Only "D" and "R" have their own text. Any other code, including an empty or null
             ' one, reads as "Normal".
-            Select Case _Status
+            Select Case Status
                 Case "D" 'Disputed
                     Return "Disputed"
                 Case "R" 'Review
@@ -688,14 +688,14 @@ Partial Public Class DLInvoiceViewModel
 
     Public ReadOnly Property Outstanding As Decimal
         Get
-            ' With no ledger collection, the result is 0 rather than _TransValue.
+            ' With no ledger collection, the result is 0 rather than TransValue.
             If Debtor_SelectLedgerViewModelCollection Is Nothing Then Return 0
             ' The sum covers only rows in vmFilteredList, not the whole ledger, so changing the
             ' filter changes this total. Only rows with TransType 520 or 560 and Status "A" count.
-            ' For example, with _TransValue 100, a 520 row of -30 with status "A", a 520 row of
+            ' For example, with TransValue 100, a 520 row of -30 with status "A", a 520 row of
             ' -20 with status "P" and a 560 row of -10 with status "R", the result is 70.
             ' RequestedValue rows that are null are skipped by Sum, and an empty match gives 0.
-            Return _TransValue + Debtor_SelectLedgerViewModelCollection.vmFilteredList.Where(Function(x) (x.TransType = 520 Or x.TransType = 560) And x.Status = "A").Sum(Function(x) x.RequestedValue).GetValueOrDefault()
+            Return TransValue + Debtor_SelectLedgerViewModelCollection.vmFilteredList.Where(Function(x) (x.TransType = 520 Or x.TransType = 560) And x.Status = "A").Sum(Function(x) x.RequestedValue).GetValueOrDefault()
         End Get
     End Property
 
@@ -723,12 +723,12 @@ Partial Public Class DLInvoiceViewModel
 
     Public ReadOnly Property NettOutstanding As Decimal
         Get
-            ' With no ledger collection, the result is 0 rather than _TransValue.
+            ' With no ledger collection, the result is 0 rather than TransValue.
             If Debtor_SelectLedgerViewModelCollection Is Nothing Then Return 0
             ' This uses the same rows as Outstanding but keeps every status except "R". With the
             ' example under Outstanding (100, then -30 "A", -20 "P", -10 "R"), this gives 100 - 30
             ' - 20 = 50.
-            Return _TransValue + Debtor_SelectLedgerViewModelCollection.vmFilteredList.Where(Function(x) (x.TransType = 520 Or x.TransType = 560) And x.Status <> "R").Sum(Function(x) x.RequestedValue).GetValueOrDefault()
+            Return TransValue + Debtor_SelectLedgerViewModelCollection.vmFilteredList.Where(Function(x) (x.TransType = 520 Or x.TransType = 560) And x.Status <> "R").Sum(Function(x) x.RequestedValue).GetValueOrDefault()
         End Get
     End Property
 

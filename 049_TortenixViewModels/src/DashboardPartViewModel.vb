@@ -621,7 +621,7 @@ Public Class DashboardPartViewModel
 			' "DashboardItem_DashboardItemLK" and "DashboardItem_DisplayName" notifications. Every
 			' DashboardItem_* property reads through this getter, so any of them can start the
 			' same check.
-			Task.Run(Async Function() Await EnsureDashboardItem_DashboardItemLKLoaded())
+			Task.Run(Function() EnsureDashboardItem_DashboardItemLKLoaded())
 		End If
 		End If
 		Return m_DashboardItem_DashboardItemLK

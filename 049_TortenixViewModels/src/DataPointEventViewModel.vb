@@ -366,7 +366,7 @@ Public Class DataPointEventViewModel
       ' Reading DataXML triggers the lazy load. Deleted records are never fetched, and a read
       ' already in progress or already completed is not repeated.
       If (ItemModel IsNot Nothing) Then
-        If (ItemModel.ObjectState <> SC.DataEnums.ObjectStateEnum.Deleted AndAlso
+        If (ItemModel.ObjectState <> DataEnums.ObjectStateEnum.Deleted AndAlso
           ItemModel.DataXML_Read = False AndAlso ItemModel.DataXML_Reading = False) Then ReadDataXML()
         ' This returns whatever ItemModel holds right now, which is the unloaded value until
         ' ReadDataXML completes and raises DataXML again.

@@ -217,14 +217,14 @@ Partial Public Class DebtorViewModel
                         Dim dm As LKDebtorModel = replyContext.Model
 
                         ' A new account is appended to the list. An existing one has its model
-                        ' swapped in place, matched by EqualsLK. If nothing matches, the list is
+                        ' swapped in place, matched by its Debtor key. If nothing matches, the list is
                         ' left as it is.
                         If .ItemModel.WasAdded Then
                             If Not LKDebtorViewModelCollection.vmLK Is Nothing Then
                                 LKDebtorViewModelCollection.vmLK.Add(New LKDebtorViewModel With {.LKDebtorModel = dm})
                             End If
                         Else
-                            Dim lkvm As LKDebtorViewModel = LKDebtorViewModelCollection.vmLK.Where(AddressOf .EqualsLK).FirstOrDefault
+                            Dim lkvm As LKDebtorViewModel = LKDebtorViewModelCollection.vmLK.Where(Function(x) x.ID = .Debtor).FirstOrDefault
                             If Not lkvm Is Nothing Then
                                 lkvm.LKDebtorModel = dm
                             End If
@@ -237,7 +237,7 @@ Partial Public Class DebtorViewModel
                 Dim lkvm As LKDebtorViewModel = Nothing
                 Dim dm As LKDebtorModel
                 If Not LKDebtorViewModelCollection Is Nothing Then
-                    lkvm = LKDebtorViewModelCollection.vmLK.Where(AddressOf .EqualsLK).FirstOrDefault
+                    lkvm = LKDebtorViewModelCollection.vmLK.Where(Function(x) x.ID = .Debtor).FirstOrDefault
                     dm = lkvm.LKDebtorModel
                     LKDebtorViewModelCollection.vmLK.Remove(lkvm)
                 End If

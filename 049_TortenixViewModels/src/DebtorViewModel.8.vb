@@ -41,9 +41,9 @@ Partial Public Class DebtorViewModel
 						Dim currentServiceTypeModel = New Models.LKServiceTypeModel
 						' This search runs only after the service-type lookups have been
 						' awaited, so that load must stay ahead of it. If no entry has the
-						' activity's ServiceTypeID, FirstOrDefault returns Nothing and reading
+						' activity's service type, FirstOrDefault returns Nothing and reading
 						' LKServiceTypeModel throws. With duplicate IDs the first match wins.
-						currentServiceTypeModel = (From c In ServiceTypeLK Where c.ID = activity.ServiceTypeID).FirstOrDefault.LKServiceTypeModel
+						currentServiceTypeModel = (From c In ServiceTypeLK Where c.ID = activity.ActivityServiceType).FirstOrDefault.LKServiceTypeModel
 						success = Await activity.ParentCollection.ProcessActivityCommandAsync(Param, currentServiceTypeModel, activity.ActivityDsc)
 
 					' This case and the ones after it repeat the exam session steps, with only
@@ -55,7 +55,7 @@ Partial Public Class DebtorViewModel
 						Await LoadListLookups(vmDebtorListLookupEnum.ServiceType)
 						Await activity.ParentCollection.LoadLookups()
 						Dim currentServiceTypeModel = New Models.LKServiceTypeModel
-						currentServiceTypeModel = (From c In ServiceTypeLK Where c.ID = activity.ServiceTypeID).FirstOrDefault.LKServiceTypeModel
+						currentServiceTypeModel = (From c In ServiceTypeLK Where c.ID = activity.ActivityServiceType).FirstOrDefault.LKServiceTypeModel
 						success = Await activity.ParentCollection.ProcessActivityCommandAsync(Param, currentServiceTypeModel, activity.ActivityDsc)
 
 					Case ServiceTypeModel.ServiceTypeCategoryEnum.ExamSessionApplication ' 20.08.12
@@ -65,7 +65,7 @@ Partial Public Class DebtorViewModel
 						Await LoadListLookups(vmDebtorListLookupEnum.ServiceType)
 						Await activity.ParentCollection.LoadLookups()
 						Dim currentServiceTypeModel = New Models.LKServiceTypeModel
-						currentServiceTypeModel = (From c In ServiceTypeLK Where c.ID = activity.ServiceTypeID).FirstOrDefault.LKServiceTypeModel
+						currentServiceTypeModel = (From c In ServiceTypeLK Where c.ID = activity.ActivityServiceType).FirstOrDefault.LKServiceTypeModel
 						success = Await activity.ParentCollection.ProcessActivityCommandAsync(Param, currentServiceTypeModel, activity.ActivityDsc)
 
 					Case ServiceTypeModel.ServiceTypeCategoryEnum.Study ' added 08.06.11
@@ -75,7 +75,7 @@ Partial Public Class DebtorViewModel
 						Await LoadListLookups(vmDebtorListLookupEnum.ServiceType)
 						Await activity.ParentCollection.LoadLookups()
 						Dim currentServiceTypeModel = New Models.LKServiceTypeModel
-						currentServiceTypeModel = (From c In ServiceTypeLK Where c.ID = activity.ServiceTypeID).FirstOrDefault.LKServiceTypeModel
+						currentServiceTypeModel = (From c In ServiceTypeLK Where c.ID = activity.ActivityServiceType).FirstOrDefault.LKServiceTypeModel
 						success = Await activity.ParentCollection.ProcessActivityCommandAsync(Param, currentServiceTypeModel, activity.ActivityDsc)
 
 					Case ServiceTypeModel.ServiceTypeCategoryEnum.Course ' added 08.06.11
@@ -85,7 +85,7 @@ Partial Public Class DebtorViewModel
 						Await LoadListLookups(vmDebtorListLookupEnum.ServiceType)
 						Await activity.ParentCollection.LoadLookups()
 						Dim currentServiceTypeModel = New Models.LKServiceTypeModel
-						currentServiceTypeModel = (From c In ServiceTypeLK Where c.ID = activity.ServiceTypeID).FirstOrDefault.LKServiceTypeModel
+						currentServiceTypeModel = (From c In ServiceTypeLK Where c.ID = activity.ActivityServiceType).FirstOrDefault.LKServiceTypeModel
 						success = Await activity.ParentCollection.ProcessActivityCommandAsync(Param, currentServiceTypeModel, activity.ActivityDsc)
 
 					' Tuition and Group share one view model type. Only this case also passes
@@ -98,7 +98,7 @@ Partial Public Class DebtorViewModel
 						Await LoadListLookups(vmDebtorListLookupEnum.ServiceType)
 						Await activity.ParentCollection.LoadLookups()
 						Dim currentServiceTypeModel = New Models.LKServiceTypeModel
-						currentServiceTypeModel = (From c In ServiceTypeLK Where c.ID = activity.ServiceTypeID).FirstOrDefault.LKServiceTypeModel
+						currentServiceTypeModel = (From c In ServiceTypeLK Where c.ID = activity.ActivityServiceType).FirstOrDefault.LKServiceTypeModel
 						success = Await activity.ParentCollection.ProcessActivityCommandAsync(Param, activity, currentServiceTypeModel, activity.ActivityDsc)
 
 					Case ServiceTypeModel.ServiceTypeCategoryEnum.Hire
@@ -108,7 +108,7 @@ Partial Public Class DebtorViewModel
 						Await LoadListLookups(vmDebtorListLookupEnum.ServiceType)
 						Await activity.ParentCollection.LoadLookups()
 						Dim currentServiceTypeModel = New Models.LKServiceTypeModel
-						currentServiceTypeModel = (From c In ServiceTypeLK Where c.ID = activity.ServiceTypeID).FirstOrDefault.LKServiceTypeModel
+						currentServiceTypeModel = (From c In ServiceTypeLK Where c.ID = activity.ActivityServiceType).FirstOrDefault.LKServiceTypeModel
 						success = Await activity.ParentCollection.ProcessActivityCommandAsync(Param, currentServiceTypeModel, activity.ActivityDsc)
 
 				End Select

@@ -12,7 +12,7 @@ Partial Public Class DebtorViewModel
 
         Dim reply As Tortenix.Xperios.Core.ServerReplyContext
 
-        reply = Await UpdateListAsync()
+        reply = Await MyBase.BeforeUpdateUserCode()
 
         If Not IsNothing(Debtor_SelectLedgerViewModelCollection) Then
             ' Only ledger entries with TransType 110 are visited, and for each only the current
@@ -44,7 +44,7 @@ Partial Public Class DebtorViewModel
 
         Dim reply As Tortenix.Xperios.Core.ServerReplyContext
 
-        reply = Await UpdateListAsync()
+        reply = Await MyBase.AfterUpdateUserCode()
 
         If Not IsNothing(PupilActivityViewModelCollection) Then
             reply = Await PupilActivityViewModelCollection.UpdateListAsync

@@ -218,9 +218,9 @@ Partial Public Class DiaryViewModel
 			If result IsNot Nothing Then
 				Return result.ToList
 			ElseIf TaskResultLK IsNot Nothing Then
-				' The choices are filtered by TaskResultLKValidation. This filter runs only when
-				' GetAvailableLK returns Nothing.
-				Return TaskResultLK.Where(AddressOf TaskResultLKValidation).ToList
+				' Archived results are left out. This filter runs only when GetAvailableLK returns
+				' Nothing.
+				Return TaskResultLK.Where(Function(x) Not x.Archive).ToList
 			Else
 				Return Nothing
 			End If
@@ -250,9 +250,9 @@ Partial Public Class DiaryViewModel
 			If result IsNot Nothing Then
 				Return result.ToList
 			ElseIf RegisterKeyLK IsNot Nothing Then
-				' The choices are filtered by RegisterKeyLKValidation. This filter runs only when
-				' GetAvailableLK returns Nothing.
-				Return RegisterKeyLK.Where(AddressOf RegisterKeyLKValidation).ToList
+				' Archived register keys are left out. This filter runs only when GetAvailableLK
+				' returns Nothing.
+				Return RegisterKeyLK.Where(Function(x) Not x.Archive).ToList
 			Else
 				Return Nothing
 			End If
@@ -269,7 +269,7 @@ Partial Public Class DiaryViewModel
 			If (Owner <> Nothing) Then
 				If m_Owner_ContactLK Is Nothing OrElse
 				   m_Owner_ContactLK.ID <> Owner Then
-					Task.Run(Function() FetchContactLK.Owner(Me))
+					Task.Run(Function() EnsureOwner_ContactLKLoaded())
 				End If
 			End If
 			Return m_Owner_ContactLK

@@ -50,7 +50,7 @@ Partial Public Class DiaryViewModel
             End Select
         End Get
     End Property
-    <VSEditor(NameOf(tblTaskResult), NameOf(tblTaskResult.Archive))>
+    <VSEditor("tblTaskResult", "Archive")>
     Public ReadOnly Property TaskResult_Archive As Boolean
         Get
             ' The designer has no lookup to read, so a fixed value is shown.
@@ -91,7 +91,7 @@ Partial Public Class DiaryViewModel
             End Select
         End Get
     End Property
-    <VSEditor(NameOf(tblTaskResult), NameOf(tblTaskResult.ColourHex), MaxLength:=7)>
+    <VSEditor("tblTaskResult", "ColourHex", MaxLength:=7)>
     Public ReadOnly Property TaskResult_ColourHex As String
         Get
             ' The designer shows this placeholder text in place of a real colour.
@@ -137,7 +137,7 @@ Partial Public Class DiaryViewModel
             End Select
         End Get
     End Property
-    <VSEditor(NameOf(tblTaskResult), NameOf(tblTaskResult.AvailableOnline))>
+    <VSEditor("tblTaskResult", "AvailableOnline")>
     Public ReadOnly Property TaskResult_AvailableOnline As Boolean
         Get
             If Bootstrapper.isDesignMode Then Return False

@@ -16,9 +16,9 @@ Partial Public Class DiaryViewModel
       If ActivityPlanYear.HasValue Then
         ' Reload only when nothing is cached or the cached record's ID no longer matches
         ' ActivityPlanYear. The getter itself never assigns m_ActivityPlanYear_ActivityPlanYearLK;
-        ' it returns whatever the field holds after LoadModel, which receives Me.
+        ' the background load does, and this read returns whatever the field holds now.
         If m_ActivityPlanYear_ActivityPlanYearLK Is Nothing OrElse
-           m_ActivityPlanYear_ActivityPlanYearLK.ID <> ActivityPlanYear Then Bootstrapper.LoadModel(Of LKActivityPlanYearViewModel)(ActivityPlanYear, Me)
+           m_ActivityPlanYear_ActivityPlanYearLK.ID <> ActivityPlanYear Then Task.Run(Function() EnsureActivityPlanYear_ActivityPlanYearLKLoaded())
       End If
       Return m_ActivityPlanYear_ActivityPlanYearLK
     End Get

@@ -51,7 +51,7 @@ Partial Public Class DiscountCodeViewModel
                             End If
                         Else
                             Dim vmlk As LKDiscountCodeViewModel
-                            vmlk = LKDiscountCodeViewModelCollection.vmLK.Where(Function(x) x.DiscountCodeID = mlk.DiscountCodeID).FirstOrDefault
+                            vmlk = LKDiscountCodeViewModelCollection.vmLK.Where(Function(x) x.ID = mlk.DiscountCodeID).FirstOrDefault
                             If Not vmlk Is Nothing Then
                                 vmlk.LKDiscountCodeModel = mlk
                             End If
@@ -64,7 +64,7 @@ Partial Public Class DiscountCodeViewModel
             vmlk = Nothing
             ' On delete, the list entry is removed before the sync delete is sent.
             If Not LKDiscountCodeViewModelCollection Is Nothing Then
-                vmlk = LKDiscountCodeViewModelCollection.vmLK.Where(Function(x) x.DiscountCodeID = DiscountCodeID).FirstOrDefault
+                vmlk = LKDiscountCodeViewModelCollection.vmLK.Where(Function(x) x.ID = DiscountCodeID).FirstOrDefault
                 Dim mlkr As LKDiscountCodeModel
                 mlkr = vmlk.LKDiscountCodeModel
                 LKDiscountCodeViewModelCollection.vmLK.Remove(vmlk)

@@ -23,7 +23,7 @@ Partial Public Class ExamSessionApplicantViewModel : Inherits PupilActivityViewM
                     ' returns whatever is cached now, which is Nothing on the first read or
                     ' the old pupil's row after PupilID changes. Every read made while the
                     ' cache is missing or stale starts another load.
-                    Task.Run(Async Function() Await LoadLookupValue("PupilID"))
+                    Task.Run(Function() EnsurePupilID_PupilLKLoaded())
                 End If
             End If
             ' Every PupilID_* property below reads through this getter. All of them show

@@ -1,9 +1,32 @@
+Imports System.Collections.ObjectModel
 Imports Tortenix.Core
 Imports Tortenix.Core.ViewModels
 Imports Zendevio.DataProxy
 Imports Zendevio.ViewModels
 
 Partial Public Class FinanceManager
+
+    ''' <summary>
+    ''' The finance commands that ProcessCommand carries out, as tool bar items for the record card
+    ''' that holds this manager. Each item's visibility asks the card's own ShowToolBarTool, which
+    ''' passes finance keys on to this manager's ShowToolBarTool.
+    ''' </summary>
+    Public Function DefineMenuToolBar(ShowToolBarTool As Func(Of String, Boolean?)) As ObservableCollection(Of ToolBarItem)
+        Dim Icons As New TortenixIcons
+        Dim Items As New ObservableCollection(Of ToolBarItem) From {
+            New ToolBarItem With {.ToolBarItemKey = "SepFinance", .ToolBarItemType = ToolBarItem.ToolBarItemTypeEnum.Separator}}
+        For Each Command In {("PostReceipt", "Post Receipt"), ("PostRefund", "Post Refund"), ("PostCredit", "Post Credit"),
+                             ("PostWriteOff", "Post Write Off"), ("PostReturnedReceipt", "Post Returned Receipt"),
+                             ("CancelAdjustment", "Cancel Adjustment"), ("ToggleInvoiceStatus", "Change Invoice Status"),
+                             ("HoldSchedule", "Hold Payment Schedule"), ("ReleaseSchedule", "Release Payment Schedule")}
+            Dim Key As String = Command.Item1
+            Items.Add(New ToolBarItem With {.ToolBarItemKey = Key,
+                                            .ToolBarToolTip = Language.GetLanguageString(Key, Command.Item2),
+                                            .ButtonPath = Icons.GetIconPath(Key),
+                                            .ToolBarItemVisibleAction = Function() ShowToolBarTool(Key)})
+        Next
+        Return Items
+    End Function
 
     ''' <summary>
     ''' Returns True only when the action named by ToolBarItemKey is allowed for the current

@@ -682,7 +682,7 @@ Public Class LKBookerViewModel
             ' setter's change notifications. A lookup is started only while ZendevioLoaded is
             ' False and a contact ID is present.
             If ZendevioContactID IsNot Nothing AndAlso ZendevioLoaded = False Then
-                Task.Run(Async Function() Await GetZendevioDetails())
+                Task.Run(Function() GetZendevioDetails())
             End If
             Return m_ZendevioContactModel
         End Get

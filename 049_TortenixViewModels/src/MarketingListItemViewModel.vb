@@ -603,7 +603,7 @@ Public Class MarketingListItemViewModel
 				If m_ContactID_ContactLK Is Nothing OrElse m_ContactID_ContactLK.ID <> ContactID Then
 					'NOTE - This next line of code is executed as a background task (ie the code will be executed in sequence with other UI updates as a result of some change and will be executed asynchronously)
 					'USE A DIFFERENT synchronisation technique, such as a timer, if you want this line of code to execute as soon as possible, or you expect a change intiated from JS
-					Task.Run(Async Function() Await EnsureContactID_ContactLKLoaded())
+					Task.Run(Function() EnsureContactID_ContactLKLoaded())
 				End If
 			End If
 			Return m_ContactID_ContactLK

@@ -419,7 +419,7 @@ Partial Public Class OnlinePaymentViewModel
           ' whatever is cached. The first read after CardScheduleLine changes returns Nothing or
           ' the previously cached line. Every read while the key and cached ID still differ
           ' starts another load.
-          Task.Run(Async Function() Await CreateCardScheduleLine_CardScheduleLineLKAsync())
+          Task.Run(Function() CreateCardScheduleLine_CardScheduleLineLKAsync())
         End If
       End If
       Return m_CardScheduleLine_CardScheduleLineLK
@@ -974,4 +974,19 @@ Partial Public Class OnlinePaymentViewModel
 
 
 #End Region
+  ''' <summary>
+  ''' Loads the lookup row of CardScheduleLine into the cache, as the other lookups of the
+  ''' payment do; a failed lookup is shown and the cache keeps its old value.
+  ''' </summary>
+  Private Async Function CreateCardScheduleLine_CardScheduleLineLKAsync() As Task
+    If Not CardScheduleLine.HasValue Then Return
+    Dim reply = Await New Tortenix.DataProxy.CardScheduleLineProxy().CardScheduleLineLookupItemAsync(CardScheduleLine.Value, False)
+    If reply.Success Then
+      m_CardScheduleLine_CardScheduleLineLK = New LKCardScheduleLineViewModel With {.LKCardScheduleLineModel = reply.Model}
+      RaisePropertyChanged(NameOf(CardScheduleLine_CardScheduleLineLK))
+    Else
+      DisplayErrorMessage("Lookup CardScheduleLine", reply.ErrorContext, Nothing)
+    End If
+  End Function
+
 End Class

@@ -1,0 +1,26 @@
+#Region "Imports"
+
+Imports System.Runtime.CompilerServices
+Imports HtmlAgilityPack
+Imports Tortenix.Xperios.Core
+Imports Tortenix.Xperios.Models
+
+#End Region
+
+Partial Public Class PupilViewModel
+
+    'New Item cancelled and returned to ViewMode
+    Public Function AfterCancelNewItemAsync() As Task
+        ' The toolbar is refreshed after the contact's cancel, so the buttons reflect the state
+        ' after cancelling.
+        AddHandler ContactViewModel.AfterCancel, Sub() RefreshToolbar()
+        Return MyBase.AfterCancelNewItemAsync()
+    End Function
+
+    'Item refreshed
+    Public Function AfterRefreshItemAsync() As Task(Of ServerReplyContext)
+        AddHandler ContactViewModel.AfterRefresh, Sub() RefreshToolbar()
+        Return MyBase.AfterRefreshItemAsync
+    End Function
+
+End Class
