@@ -449,6 +449,13 @@ Partial Public Class PupilActivityViewModelCollection
         End Get
     End Property
 
+    Public ReadOnly Property WaitingList As IEnumerable(Of IPupilActivityViewModel)
+        Get
+            ' The group members with status Waiting, ordered by LastName, as AlumniList.
+            Return VmList.Where(Function(x As IPupilActivityViewModel) CType(x, GroupMemberViewModel).ObjectState <> ObjectStateEnum.Deleted AndAlso CType(x, GroupMemberViewModel).Status = GroupMemberModel.StatusEnum.Waiting).OrderBy(Function(x As IPupilActivityViewModel) x.LastName)
+        End Get
+    End Property
+
     Public Property LKAuditionViewModelCollection As LKAuditionViewModelCollection
         Get
             Return m_LKAuditionViewModelCollection

@@ -26,7 +26,7 @@ Partial Public Class ActivityPlanYearViewModel
 
 
         'start with the diaries associated with this activity plan year
-        Dim ReplyContext = Await ActivityPlanViewModelCollection.DiaryViewModelCollection.GetDiaryByActivityPlanYearLookupAsync(ActivityPlan, ActivityPlanYear, ActivityPlanViewModel.VenueID)
+        Dim ReplyContext = Await ActivityPlanViewModelCollection.DiaryViewModelCollection.GetDiaryByActivityPlanYearLookupAsync(ActivityPlanYear)
 
 
         ' On failure the lookup's own reply is passed back and none of the loaded flags below
@@ -79,467 +79,65 @@ Partial Public Class ActivityPlanYearViewModel
 
     End Function
 
-
     ''' <summary>
-    ''' Rebuilds every diary entry for an activity that already has diaries. Caches are flushed
-    ''' and the activity diaries are rebuilt twice, once before and once after the pupil
-    ''' schedule and non-working time are reloaded, so the final rebuild starts from a clean
-    ''' cache.
-    ''' </summary>
-    Public Async Function DiariseExistingActivityAsync(EditRecurrenceMode As Boolean) As Threading.Tasks.Task(Of ServerReplyContext)
-
-        'clear out the stored schedule project times
-        FlushActivityInstanceScheduleLookupList()
-
-        ' Cleared here so the non-working time requested further down is read again rather
-        ' than taken from earlier results.
-        ClearNonWorkingTimeCache()
-
-
-        'this activity may be a term based activity
-        'in this instance we are going to grab them as a whole (i.e. the entire diary)
-        'so first we should flush that cache
-        ClearActivityInstanceDiaries(DiaryInstanceOfList:=Nothing, DeleteStandardSingleDiaries:=True)
-
-        'Then recreate the activity diaries base object
-        'This should have all the default info in it
-        'i.e. the activity level info
-        GetActivityDiaries()
-
-        'in this instance we need to rebuild the activity..
-        'we have a number of venue schedules amongst other things
-        If Not ActivityPlan.VenueActivityPlanScheduleGuid Is Nothing AndAlso Not ActivityPlanYear.DefaultVenueControlsSchedule = True Then
-
-            'rebuild the schedules template list
-            ScheduleTemplateModelList = Nothing
-
-            ' Runs only when the plan has a venue schedule and the year's default schedule is
-            ' not venue controlled. The template list is set to Nothing first so this call
-            ' builds it again.
-            GetVenueScheduleTemplateViewModels()
-
-        End If
-
-
-        'see if we need to adopt a group based schedule
-        'pass in the object & the default schedule zerod event argument list
-        Dim PupilDiaryTransitionConstraints As List(Of TransitionConstraint) = ActivityPlanViewModelCollection.GroupedDiaryViewModelCollection.GetConstraintsForPupilInGroupsAssociatedToActivityGroups(Pupil?.PupilInfo.EntityGuid, ActivityPlanViewModel.ActivityPlanGuid, ActivityPlanYear.EntityGuid, False)
-
-
-        'we need to clear out the schedule cache before we go and reload/recache it
-        ResetScheduleCache()
-
-
-        'load the schedule into the cache....
-        'this will also default all the parts up we can generate the new diaries
-        Await GetPupilScheduleAppliesAfterYearStartAsync(Pupil, If(ActivityPlanYear?.Schedule.PreferAlternateTimeTable, False))
-
-
-        'update our cache history straight away
-        SetProjectedDiaryCache(Pupil)
-
-        'VERY IMPORTANT... make sure you update all aspects of the diary & get the pupil ready.. Note: Pupil remains open through the session
-        'make sure we use that object to blend / merge the existing time table
-        'the tod hours update will notify the window, which will segway into update the proj times on recurrence.. hence we need the 'CACHE object to resync every time we loop.
-        'so first things first... flush the cache object again
-        'and repopuldate
-        ResetScheduleCache()
-
-        'After the table has built and the TOD notified we can set our projected cache with our START SCHEDULE to establish a new baseline for the change
-        SetProjectedDiaryCache(Pupil)
-
-
-        'Set all dates clocked sofar
-        'Set and complex bindiungs
-        If Not Pupil Is Nothing Then
-
-            ' Bindings are calculated before dates clocked, and both run only when a pupil is
-            ' set.
-            Pupil.CalculateComplexBindings()
-
-            ' Dates clocked are measured against the pupil's school bound non-working time
-            ' only, matching the school bound load below.
-            Pupil.CalculateDatesClocked(Pupil.StartSchoolBoundNonWorkingTimeList)
-
-        End If
-
-
-        'we also need to load in the non working time associated with the pupil
-        'get school bound
-        'we don't need to do any of these except school bound
-        'school bound inevitably covers everything else, even if it's a blanket time off covering the whole holidays
-        'so should cover everything beyond it (when generating this new set of NWT) so there's no point in returning anything more than school bound
-        'The only time you you can imagine the other levels having an affect would be in the event of some non working blocks booked in the last minute,
-        'within the active time frame and that do NOT exist in the school bound group, and hence are picked up in the non school bound group
-        'But for obvious reasons you cant make, for example, a pupil based block off an hour ago - the automatic default blocks often do (in the diary) but you can't we we have done it for you
-        'block an hour ago. It would have no effect - because you would have already marked yourself as absent.
-        'this just seems to have the potential to introduce the potential to duplicate NWT, maybe more than once with the exact same details - if for example we were to create a new diary today (real time)
-        'yet the non working blocks mirror the instance of additional 'PROVISION' - which won't be included within school bound (why would they be?)
-        'they will be marked as 'NON SCHOOL BOUND'... so they were accidentally getting duplicate (perhaps a few times over)
-        'this now guarantees the same level of NWT, at the same time, with the same details
-        GetNonWorkingTimeModelAppliesByYear(ActivityPlanYear, True, False)
-
-
-        'before we run this temp... make sure we flush any cache out first
-        'this will flush and none duplications we have before running (via a standard refresh as it getting things used to)
-        ClearActivityInstanceDiaries(DiaryInstanceOfList:=Nothing, DeleteStandardSingleDiaries:=True)
-
-
-        'We should also protect against the potential for duplications.. by now flushing any diary entries we have in the cache RESTART
-        ActivityPlanViewModelCollection.GroupedDiaryViewModelCollection.PupilDiaryViewModelDictionary(Pupil.PupilInfo.EntityGuid).ClearActivityInstanceDiaries(DiaryInstanceOfList:=Nothing, DeleteStandardSingleDiaries:=True)
-
-
-        'Then recreate the activity diaries base object
-        'This should have all the default info in it
-        'i.e. the activity level info
-        GetActivityDiaries()
-
-
-        'we also need to load in the teacher NWT
-        'may need to be refactored to try and fit into the activity level scope
-        GetTeacherNonWorkingTimeModelListByYear()
-
-
-        '2nd attempt, seems to create replacement diaries with no concern for a duplicate/clash resolution.. but at a nested learning level still maintains clash resoloution
-        'its really the root object that has no clash resolution...
-        Return Await RecreateDiaryEntries(EditRecurrenceMode)
-
-
-    End Function
-
-
-    ''' <summary>
-    ''' Creates the first diaries for a new activity. When an academic year is given, the first
-    ''' term's start is used as the start date passed to the rebuild.
-    ''' </summary>
-    Public Async Function DiariseNewActivityAsync(LKAcademicYearViewModel As LKAcademicYearViewModel) As Threading.Tasks.Task(Of ServerReplyContext)
-
-        'in this instance we need to attach schedules to the activity, because they don't exist
-        Dim ScheduleViewModel As ScheduleViewModel = Nothing
-
-        'see if we need to adopt a venue schedule
-        'for the activity plan (venue based schedule)
-        If Not ActivityPlan.VenueActivityPlanScheduleGuid Is Nothing _
-            AndAlso Not ActivityPlanYear.Schedule Is Nothing Then
-
-            'create an instance of the schedule
-            'associated with this model 
-            ScheduleViewModel = New ScheduleViewModel
-            ' The new schedule starts unpublished and tied to this plan and year. It is marked
-            ' as not venue controlled because it belongs to the activity.
-            ScheduleViewModel.IsPublished = False
-            ScheduleViewModel.ActivityPlanGuid = ActivityPlanYear.ActivityPlanGuid
-            ScheduleViewModel.ActivityPlanYearGuid = ActivityPlanYear.EntityGuid
-            ScheduleViewModel.VenueControlsSchedule = False
-
-            ' The schedule model is taken from the year's schedule through Clone rather than
-            ' by assigning the same reference.
-            ScheduleViewModel.ScheduleModel = ActivityPlanYear.Schedule.Clone(Nothing)
-
-
-        End If
-
-        'get first terms start time
-        Dim StartDate As Date = ActivityPlanYear.StartDate
-
-        ' Without an academic year the start date stays at the activity plan year's start.
-        If Not LKAcademicYearViewModel Is Nothing Then
-
-            StartDate = LKAcademicYearViewModel.LKAcademicYearTermViewModelList.FirstOrDefault?.LKAcademicYearTermModel.StartDate
-
-
-        End If
-
-
-        'see if we need to load a list of non working blocks in this instance
-        Dim ReplyContext As ServerObjectListReplyContext(Of NonWorkingTimeModel) = _
-            Await ActivityPlanViewModelCollection.NonWorkingTimeViewModelCollection.GetNonWorkingTimeItemsByYearAsync(ActivityPlanYear, False)
-
-
-        ' On failure nothing below runs, so teacher non-working time is not loaded and pay
-        ' claims are not defaulted.
-        If ReplyContext.Success = False Then
-
-            Return ReplyContext
-
-        End If
-
-
-        'we also need to load in the teacher NWT
-        'may need to be refactored to try and fit into the activity level scope
-        GetTeacherNonWorkingTimeModelListByYear()
-
-
-        'to set the payclaim rates / teacher columns etc
-        'Loop thru all the diary teachers and run them through the diary claim factory
-        'we only want to do this once the teacher has a diary populated otherwise we generate
-        'additional levels of diary and recursive errors
-        For Each DiaryTeacherViewModel As DiaryTeacherViewModel In DiaryTeacherViewModelList
-
-
-
-            ' The True argument is applied to every diary teacher before the schedule cache is
-            ' reset and the diaries are recreated.
-            DiaryTeacherViewModel.DefaultPayClaimArrayFromDetails(True)
-
-        Next
-
-
-        'Flush the history cache as this isnt needed for new activities,
-        'doing this also ensures the start times etc are marked as good
-        'then we know its safe to ignore the start cache
-        ResetScheduleCache()
-
-        'make sure we populate the venue level context
-        Dim VenueNonWorkingTimeList As List(Of NonWorkingTimeModel) = _
-            (From NonWorkingTime As NonWorkingTimeModel In ReplyContext.ServerObjectList _
-            Where NonWorkingTime.EntityGuid = ActivityPlanYear.VenueNonWorkingTimeGuid).ToList
-
-
-        'an ActivityPlanYear will ALWAYS have a venue
-        'therefore lets render the new session
-        Dim ActivityPlanYearTuple As Tuple(Of ActivityPlanYearViewModel, ScheduleViewModel) = _
-            New Tuple(Of ActivityPlanYearViewModel, ScheduleViewModel)(Me, ScheduleViewModel)
-
-        'create a brand new diary based on this schedule
-        'from the new start date specified on the form 
-        'with a duration based on the activity plan year as we don't yet know the end date
-        'we get this though by updating the start date
-        'so for the time being pass in the activity plan end date as that too will be the recurrence end date, as we have no end date specified.
-        Return Await RecreateDiaryEntries(False, ActivityPlanYear.StartDate, True, New NonWorkingTimeModel() {}, Nothing, StartDate, VenueNonWorkingTimeList, Nothing)
-
-
-    End Function
-
-
-    ''' <summary>
-    ''' Rebuilds diaries from the amended entry's projected start up to the year's end date.
-    ''' Activity, venue and venue sub non-working time are gathered first, then persisted
-    ''' diaries are purged before any new ones are made.
+    ''' Applies an amended entry to the entries of this plan year that follow it, when
+    ''' ApplyChangeToAllFollowing is set: they move by the same shift from OrgStartDateTime
+    ''' (only when EditDayAndTime) and take its duration and room. Make-up entries keep their own
+    ''' dates. The changes are saved with the plan.
     ''' </summary>
     Public Async Function DiariseEntryChangedAsync(AmendedDiaryViewModel As DiaryViewModel, EditDayAndTime As Boolean, Optional TeacherList As Dictionary(Of Guid, TeacherInfo) = Nothing) As Threading.Tasks.Task(Of ServerReplyContext)
+        Dim ReplyContext = Await LoadDiaryAsync()
+        If ReplyContext.Success = False OrElse ActivityPlanViewModelCollection.ApplyChangeToAllFollowing = False Then Return ReplyContext
 
-        'we have the diary view model
-        'discover what property got changed and then redraw the diaries
-        'from this point onward
-        'THIS IMPORTANT
-        With AmendedDiaryViewModel
+        Dim Shift As TimeSpan = TimeSpan.Zero
+        If EditDayAndTime AndAlso AmendedDiaryViewModel.StartDateTime IsNot Nothing AndAlso AmendedDiaryViewModel.OrgStartDateTime IsNot Nothing Then
+            Shift = AmendedDiaryViewModel.StartDateTime.Value - AmendedDiaryViewModel.OrgStartDateTime.Value
+        End If
 
-            'in this instance we need to rebuild the activity..
-            'we have a number of venue schedules amongst other things
-            If Not ActivityPlan.VenueActivityPlanScheduleGuid Is Nothing AndAlso Not ActivityPlanYear.DefaultVenueControlsSchedule = True Then
+        For Each FollowingDiaryViewModel In (From x In ActivityPlanViewModelCollection.DiaryViewModelCollection.VmList
+                                             Where x.ActivityPlanYear = Me.ActivityPlanYear AndAlso x.MakeUp = False AndAlso x IsNot AmendedDiaryViewModel AndAlso
+                                                   x.SessionNo >= AmendedDiaryViewModel.SessionNo).ToList
+            Await FollowingDiaryViewModel.EnsureItemLoadedAsync()
+            If FollowingDiaryViewModel.StartDateTime IsNot Nothing Then FollowingDiaryViewModel.StartDateTime = FollowingDiaryViewModel.StartDateTime.Value + Shift
+            FollowingDiaryViewModel.Duration = AmendedDiaryViewModel.Duration
+            FollowingDiaryViewModel.VenueRoom = AmendedDiaryViewModel.VenueRoom
+        Next
 
-                'rebuild the schedules template list
-                ScheduleTemplateModelList = Nothing
-
-                ' Same condition as the venue rebuild for existing activities: only when the
-                ' plan has a venue schedule and the venue does not control the default.
-                GetVenueScheduleTemplateViewModels()
-
-
-            End If
-
-            'see if we need to adopt a group based schedule
-            'pass in the object & the default schedule zerod event argument list
-            Dim PupilDiaryTransitionConstraints As List(Of TransitionConstraint) = ActivityPlanViewModelCollection.GroupedDiaryViewModelCollection.GetConstraintsForPupilInGroupsAssociatedToActivityGroups(AmendedDiaryViewModel.Pupil?.PupilInfo.EntityGuid, ActivityPlanViewModel.ActivityPlanGuid, ActivityPlanYear.EntityGuid, False)
-
-            'there are none so delcare as empty
-            If PupilDiaryTransitionConstraints Is Nothing Then PupilDiaryTransitionConstraints = New List(Of TransitionConstraint)
-
-
-            'UPDATED VENUE TIMES ARE HYPOTHETICAL ONLY FOR THE CRITERIA THAT DRIVES WHICH NWT IS USED
-            'FOR ANY SUBSEQUENT DIARY'S IN FUTURE WEEKS
-            'THEY ARE NOT APPLIED TO NWT IN THE PAST
-            Dim ActivityNonWorkingTimeList As List(Of NonWorkingTimeModel) = ActivityPlanViewModelCollection.NonWorkingTimeViewModelCollection.GetYearNonWorkingTimeList(ActivityPlanYear, ActivityDiaryViewModel.ProjStart)
-
-            ' Venue non-working time is selected by the weekday of the amended entry's
-            ' projected start, not by its date.
-            Dim VenueNonWorkingTimeList As List(Of NonWorkingTimeModel)
-
-            'bounds need to be defined for this
-            VenueNonWorkingTimeList = _
-                ActivityPlanViewModelCollection.NonWorkingTimeViewModelCollection.GetVenueNonWorkingTimeListForDay(ActivityPlanYear.VenueGuid, AmendedDiaryViewModel.ProjStart.DayOfWeek)
-
-
-            'the venue also cans have sub entries e.g. fixtures
-            Dim VenueSubNonWorkingTimeList As List(Of NonWorkingTimeModel)
-
-            'bounds need to be defined for this
-            VenueSubNonWorkingTimeList = _
-                ActivityPlanViewModelCollection.NonWorkingTimeViewModelCollection.GetVenueSubNonWorkingTimeListForDay(ActivityPlanYear.VenueGuid, AmendedDiaryViewModel.ProjStart.DayOfWeek)
-
-
-            'We also need to load in the teacher NWT
-            'may need to be refactored to try and fit into the activity level scope
-            LoadTeacherNonWorkingTimeModelList(ActivityPlanYear) ' Conditional Call to check list is populated and call in need of update is made internally
-
-
-            'before we update create new diaries
-            'make sure to get rid of the old ones
-            'First up we need to clear out currently persisted diaries based on the diary end datetime
-            'this stops duplication the follows here..
-            Dim ReplyContext As ServerReplyContext = Await PurgeDiaryItemsAsync()
-
-            ' If the purge fails, nothing after it runs, so no new diaries are created on top
-            ' of entries that were not removed.
-            If ReplyContext.Success = False Then
-
-                Return ReplyContext
-
-            End If
-
-
-            'we need to clear out the schedule cache before we go and reload/recache it
-            ResetScheduleCache()
-
-
-            'stops the projected times getting carried over when you create a 2nd diary on creation of a new activity #2745
-            SetProjectedDiaryCache(Pupil)
-
-            'load the schedule into the cache....
-            'this will also default all the parts up we can generate the new diaries
-            Await GetPupilScheduleAppliesAfterYearStartAsync(Pupil, If(ActivityPlanYear?.Schedule.PreferAlternateTimeTable, False))
-
-            'VERY IMPORTANT... make sure you update all aspects of the diary & get the pupil ready.. Note: Pupil remains open through the session
-            'make sure we use that object to blend / merge the existing time table
-            'the tod hours update will notify the window, which will segway into update the proj times on recurrence.. hence we need the 'CACHE object to resync every time we loop.
-            'so first things first... flush the cache object
-            'and repopuldate
-            ResetScheduleCache()
-
-            'UPDATE THE ACTIVITY SCHEDULE CACHE WITH THE CURRENT DIARY OBJECTS SCHEDULE... 
-            'WITHOUT THIS THERE CAN BE PROBLEMS LOADING RAW STATE
-            'IN CERTAIN IRRECONCILABLE CIRCUMSTANCES... TD CREATION AFTER CHANGING THE START TIME ON A STARTDATE WITH XLUDSTART APPLIED(DAY BEFORE TERM START)
-            ActivityPlanViewModelCollection.ActivityInstanceScheduleLookupList.StoreActivityInstanceSchedule(AmendedDiaryViewModel.Pupil?.EntityGuid, AmendedDiaryViewModel.DiaryModel.ActivityPlanYearDiaryInstanceOfID, AmendedDiaryViewModel.DiaryModel.EntityGuid, AmendedDiaryViewModel.ScheduleViewModel?.ScheduleDisplayPropertiesWrapper)
-
-            'get the activity diaries base object
-            GetActivityDiaries()
-
-            'now recreate each one of the entries from the changeover date
-            Return Await RecreateDiaryEntries(False, AmendedDiaryViewModel.DiaryModel.ProjStart, True, ActivityNonWorkingTimeList.ToArray, VenueNonWorkingTimeList.ToArray, EndBoundDateTime:=ActivityPlanYear.EndDate, VenueSubNonWorkingTimeDateList:=VenueSubNonWorkingTimeList.ToArray)
-
-        End With
-
-
+        RefreshDiaryTermSummaryViewModelList()
+        Return New ServerReplyContext
     End Function
 
     ''' <summary>
-    ''' Recalculates rate charges for the pupil's diary instance through the proxy. All charge
-    ''' types are switched on and every duration total starts at zero before the call.
+    ''' Sets each term's cost to the sum of the costs of this plan year's sessions within that
+    ''' term's dates, counting the same entries as the term summary (the venue's, or the
+    ''' organisation's when the plan has no venue; make-up entries left out).
     ''' </summary>
     Public Async Function RecalculateCostAsync() As Threading.Tasks.Task(Of ServerReplyContext)
+        Dim ReplyContext = Await LoadDiaryAsync()
+        If ReplyContext.Success = False Then Return ReplyContext
 
+        Dim SessionList = (From x In ActivityPlanViewModelCollection.DiaryViewModelCollection.VmList
+                           Where x.ActivityPlanYear = Me.ActivityPlanYear AndAlso x.MakeUp = False AndAlso x.StartDateTime IsNot Nothing AndAlso
+                                 If(ActivityPlanViewModel.VenueID Is Nothing, x.ContactCategory = 32, x.Owner = ActivityPlanViewModel.VenueID)).ToList
+        Dim TermCost = Function(Term As LKAcademicYearTermViewModel) If(Term Is Nothing, 0D,
+                           SessionList.Where(Function(x) x.StartDateTime.Value.Date >= Term.FromDate.Date AndAlso x.StartDateTime.Value.Date <= Term.ToDate.Date).Sum(Function(x) x.Cost))
 
-        ' The proxy is disposed on every exit from this block, including the early return on
-        ' failure.
-        Using ACProxy As New ActivityRateChargeProxy
-
-            'only recalculate if we have a venue
-
-            Dim CalcOverheadCharge As Boolean = True
-
-            Dim CalcExtraCharge As Boolean = True
-
-            Dim CalcFreeTimeCharge As Boolean = True
-
-            Dim CalcSLACharge As Boolean = True
-
-            Dim CalcInsetAndTravel As Boolean = True
-
-
-            ' These totals start at zero and go to the proxy together with the flags above.
-            Dim PupilSlaTotal As Decimal = 0
-
-            Dim TotalMinutesClocked As Decimal = 0
-
-            Dim FreeTimeDuration As Decimal = 0
-
-
-            Dim LearningHours As Decimal = 0
-
-            Dim SelfDirectedHours As Decimal = 0
-
-            Dim TotalPupilHours As Decimal = 0
-
-            Dim TotalSessionHours As Decimal = 0
-
-            Dim InsetDuration As Decimal = 0
-
-            Dim TravelDuration As Decimal = 0
-
-
-            'get activity sessions which have zero for pupil time rate charge -if so these can be marked as JIF sessions
-            For Each DiaryViewModel As DiaryViewModel In PupilDiaryViewModelDictionary(DiaryInfo.Pupil)?.DiaryViewModelList
-
-                ' Entries without a view model or diary model are skipped rather than given a
-                ' rate charge.
-                If DiaryViewModel?.DiaryModel Is Nothing Then Continue For
-
-                ' A diary with no rate charge takes the default standard charge and is flagged
-                ' so the change is sent at its next sync.
-                If DiaryViewModel.DiaryModel.ActivityRateChargeGuid Is Nothing Then
-
-                    'if we update all the guids to assume a standard template we dont need to worry about this if JIF charging is 0
-                    DiaryViewModel.DiaryModel.ActivityRateChargeGuid = ActivityRateChargeViewModelCollection.DefaultStandardActivityRateChargeViewModel.EntityGuid
-
-                    'Flag it as required an update....
-                    'Next time it syncs it will push itself up to date
-                    DiaryViewModel.DiaryModel.ModelUpdateRequired = True
-
-
-                End If
-
-            Next
-
-            'under scope #5902 we need to default the pupil charge rate
-            'we should reset the JIF SLA to 0
-            ActivityRateChargeSetModel.PaySLARateCharge = 0
-
-            'Now reset the activity rate charges on the model for this diary instance for the pupil and calculate VAT
-            Dim ReplyContext As ServerLKModelListReplyContext(Of LKActivityRateChargeModel) = _
-                Await ACProxy.UpdateDiaryInstanceActivityRateChargeModelListAsync(CalcExtraCharge, CalcOverheadCharge, CalcFreeTimeCharge, CalcSLACharge, CalcInsetAndTravel, PupilSlaTotal, TotalMinutesClocked, FreeTimeDuration, PupilDiaryViewModelDictionary(DiaryInfo.Pupil).DiaryModelList(), VatCalculatedAtRate, VatRateCharge, CurrencySymbol, ActivityPlanYear, ActivityRateChargeSetModel, LearningHours, SelfDirectedHours, TotalPupilHours, TotalSessionHours, InsetDuration, TravelDuration)
-
-
-            ' On failure the proxy's reply is returned unchanged. The default rate charge
-            ' guids and the zeroed SLA rate set above stay in place, but no rate charge
-            ' properties or stats are refreshed.
-            If ReplyContext.Success = False Then
-
-                Return ReplyContext
-
-            Else
-
-                'if we have a success then we need to accept the values returned in the context
-                'ensure the time array is populated
-                'we have the created diary entries DateModelList
-                'we now need to convert those entries from diary entries into dates
-                PopulateActivityRateChargeProperties(BuildDateModelListFromDiaryEntries(ActivityDiaryViewModel.DiaryModelList(0)))
-
-
-                'and flush out the teacher changes to the new costs
-                For Each DiaryTeacherViewModel As DiaryTeacherViewModel In ActivityPlanViewModelCollection.DiaryViewModelCollection.GetDiaryTeacherViewModelListForActivity(ActivityPlan)
-
-
-                    ' Each teacher's stats are recalculated against the new costs before the
-                    ' activity diary's own stats.
-                    DiaryTeacherViewModel.CalculateStats()
-
-
-                Next
-
-
-                ActivityDiaryViewModel.CalculateStats()
-
-
-            End If
-
-        End Using
-
-        'went okay
+        Term1Cost = TermCost(LKAcademicYearTerm1ViewModel)
+        Term2Cost = TermCost(LKAcademicYearTerm2ViewModel)
+        Term3Cost = TermCost(LKAcademicYearTerm3ViewModel)
+        Term4Cost = TermCost(LKAcademicYearTerm4ViewModel)
+        Term5Cost = TermCost(LKAcademicYearTerm5ViewModel)
+        Term6Cost = TermCost(LKAcademicYearTerm6ViewModel)
+        RaisePropertyChanged("TotalCost")
         Return New ServerReplyContext
-
-
     End Function
+
+
+
+
+
+
+
 
 
     ''' <summary>

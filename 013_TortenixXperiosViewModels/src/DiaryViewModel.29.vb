@@ -804,20 +804,20 @@ Partial Public Class DiaryViewModel
 #Region " HelperProperty - Compare Replacement "
 
    ''' <summary>
-   ''' Only the Tuition category counts as a teacher diary. Venue and VenueRoom entries fall
+   ''' Only the Teacher category counts as a teacher diary. Centre and School entries fall
    ''' under IsVenueDiary, and any other category is neither.
    ''' </summary>
    Public ReadOnly Property IsTeacherDiary As Boolean
       Get
-         Return (Me.ContactCategory = DiaryContactCategoryEnum.Tuition)
+         Return (Me.ContactCategory = XperiosEnums.ContactCategoryEnum.Teacher)
       End Get
    End Property
 
    Public ReadOnly Property IsVenueDiary As Boolean
       Get
-         ' Both Venue and VenueRoom categories count as venue diaries. A new venue-related
+         ' Both Centre and School categories count as venue diaries. A new venue-related
          ' category must be added here to be included.
-         Return (Me.ContactCategory = DiaryContactCategoryEnum.Venue OrElse Me.ContactCategory = DiaryContactCategoryEnum.VenueRoom)
+         Return (Me.ContactCategory = XperiosEnums.ContactCategoryEnum.Centre OrElse Me.ContactCategory = XperiosEnums.ContactCategoryEnum.School)
       End Get
    End Property
 

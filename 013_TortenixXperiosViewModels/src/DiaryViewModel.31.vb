@@ -552,6 +552,16 @@ Partial Public Class DiaryViewModel
         End If
     End Sub
 
+    ''' <summary>
+    ''' Sends the entry's task result to the server (Diary/UpdateTaskResult); an entry with no task
+    ''' result or one not saved yet sends nothing.
+    ''' </summary>
+    Private Async Function SetTaskResultAsync() As Task
+        If Me.ItemModel Is Nothing OrElse Not Me.TaskResult.HasValue OrElse Me.ItemModel.ObjectState = ObjectStateEnum.Added Then Return
+        Dim Reply = Await New DiaryProxy(Me.UseMaster, False).UpdateTaskResultAsync(Me.DiaryID, Me.TaskResult.Value)
+        If Not Reply.Success Then BaseViewModel.DisplayErrorMessage("Update Task Result", Reply.ErrorContext)
+    End Function
+
 
     Public Overrides Function UserCodeCheckVisibility(ByVal PropertyName As String) As CheckVisibilityEnum
         Select Case PropertyName
@@ -632,14 +642,12 @@ Partial Public Class DiaryViewModel
         RaisePropertyChanged("TeacherNames")
         RaisePropertyChanged("TaskResult")
 
-        ' AndAlso binds tighter than OrElse, so the category test reads (ScottishCare AndAlso
-        ' Group) OrElse ContactTeacher OrElse PupilTeacher. Term summaries are not refreshed while
-        ' the year collection is diarising.
+        ' Only teacher entries under a contact's or a pupil's session refresh the term summaries.
+        ' Term summaries are not refreshed while the year collection is diarising.
         If Me.ActivityPlanViewModel IsNot Nothing AndAlso
            Me.ActivityPlanViewModel.CurrentActivityPlanYearViewModel IsNot Nothing AndAlso
            Not Me.ActivityPlanViewModel.CurrentActivityPlanYearViewModel.ParentCollection.Diarising AndAlso
-          (Me.ActivityPlanViewModel.ServiceType_ServiceTypeCategory = ServiceCategoryEnum.ScottishCare AndAlso Me.ContactCategory = ContactCategoryEnum.Group OrElse
-           Me.ContactCategory = ContactCategoryEnum.ContactTeacher OrElse
+          (Me.ContactCategory = ContactCategoryEnum.ContactTeacher OrElse
            Me.ContactCategory = ContactCategoryEnum.PupilTeacher) Then
 
             Me.ActivityPlanViewModel.CurrentActivityPlanYearViewModel.RefreshDiaryTermSummaryViewModelList()

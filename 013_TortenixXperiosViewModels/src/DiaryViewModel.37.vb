@@ -110,8 +110,4 @@ Partial Public Class DiaryViewModel
 
     End Function
 
-    Private Async Function EnsureActivityPlanYear_Loaded() As Task
-        Await EnsureActivityPlanYear_ActivityPlanYearLKLoadedAsync()
-    End Function
-
 End Class

@@ -549,7 +549,7 @@ Partial Public Class DiaryViewModel
           Return Nothing
         End If
       Else
-        Return _Result.ToList(Of LKAcademicYearViewModel)()
+        Return _Result.ToList()
       End If
     End Get
   End Property
@@ -579,7 +579,7 @@ Partial Public Class DiaryViewModel
           Return Nothing
         End If
       Else
-        Return _Result.ToList(Of LKAcademicYearTermViewModel)()
+        Return _Result.ToList()
       End If
     End Get
   End Property
@@ -609,7 +609,7 @@ Partial Public Class DiaryViewModel
           Return Nothing
         End If
       Else
-        Return _Result.ToList(Of LKAssessmentViewModel)()
+        Return _Result.ToList()
       End If
     End Get
   End Property
@@ -639,7 +639,7 @@ Partial Public Class DiaryViewModel
           Return Nothing
         End If
       Else
-        Return _Result.ToList(Of LKCentreViewModel)()
+        Return _Result.ToList()
       End If
     End Get
   End Property
@@ -669,7 +669,7 @@ Partial Public Class DiaryViewModel
           Return Nothing
         End If
       Else
-        Return _Result.ToList(Of LKConsultationEventBookingViewModel)()
+        Return _Result.ToList()
       End If
     End Get
   End Property
@@ -699,7 +699,7 @@ Partial Public Class DiaryViewModel
           Return Nothing
         End If
       Else
-        Return _Result.ToList(Of LKConsultationEventSessionViewModel)()
+        Return _Result.ToList()
       End If
     End Get
   End Property
@@ -729,7 +729,7 @@ Partial Public Class DiaryViewModel
           Return Nothing
         End If
       Else
-        Return _Result.ToList(Of LKRegisterKeyViewModel)()
+        Return _Result.ToList()
       End If
     End Get
   End Property
@@ -759,7 +759,7 @@ Partial Public Class DiaryViewModel
           Return Nothing
         End If
       Else
-        Return _Result.ToList(Of LKTaskResultViewModel)()
+        Return _Result.ToList()
       End If
     End Get
   End Property
@@ -789,7 +789,7 @@ Partial Public Class DiaryViewModel
           Return Nothing
         End If
       Else
-        Return _Result.ToList(Of LKTeacherViewModel)()
+        Return _Result.ToList()
       End If
     End Get
   End Property
@@ -819,7 +819,7 @@ Partial Public Class DiaryViewModel
           Return Nothing
         End If
       Else
-        Return _Result.ToList(Of LKTeacherContractViewModel)()
+        Return _Result.ToList()
       End If
     End Get
   End Property

@@ -68,9 +68,9 @@ Partial Public Class DiaryViewModelCollection
 
 		For Each Item In ItemList
 
-			' An entry already in the list is matched by Id and given the new model instead of
+			' An entry already in the list is matched by DiaryID and given the new model instead of
 			' getting a second view model.
-			Dvm = VmList.Where(Function(Vm) Vm.ItemId = Item.Id).FirstOrDefault
+			Dvm = VmList.Where(Function(Vm) Vm.DiaryID = Item.DiaryID).FirstOrDefault
 
 			If Dvm Is Nothing Then
 				Dvm = New DiaryViewModel(Me, True, Item, Nothing, False)

@@ -29,12 +29,12 @@ Partial Public Class DiaryViewModelCollection
 			If Not Context.Success Then Return Context
 		Next
 
-		For Each vm In From x As DiaryViewModel In VmList Where x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.WasAddedOrModifiedOrDeleted(ObjectStateAction)
+		For Each vm In From x As DiaryViewModel In VmList Where x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.IsUpdateRequired(ObjectStateAction)
 			Context = Await vm.BeforeUpdateUserCodeAsync
 			If Not Context.Success Then Return Context
 		Next
 
-		Dim ItemsToUpdate = (From x As DiaryViewModel In Me.VmList Where x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.WasAddedOrModifiedOrDeleted(ObjectStateAction) Select x.ItemModel).ToList
+		Dim ItemsToUpdate = (From x As DiaryViewModel In Me.VmList Where x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.IsUpdateRequired(ObjectStateAction) Select x.ItemModel).ToList
 
 		' With nothing to upload, the lookup refresh, sync, after-update hooks and progress
 		' step are all skipped.
@@ -59,7 +59,7 @@ Partial Public Class DiaryViewModelCollection
 				Return Context
 			End If
 
-			For Each vm As DiaryViewModel In From x As DiaryViewModel In Me.VmList Where x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.WasAddedOrModifiedOrDeleted(ObjectStateAction)
+			For Each vm As DiaryViewModel In From x As DiaryViewModel In Me.VmList Where x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.IsUpdateRequired(ObjectStateAction)
 				' A null LKDiaryViewModel makes this Nothing, which counts as false. Only
 				' entries flagged ModifyProperties are copied or deleted for syncing.
 				If vm.LKDiaryViewModel?.ModifyProperties Then
@@ -155,7 +155,7 @@ Partial Public Class DiaryViewModelCollection
 		Next
 
 		'Accepts changes. Removes deleted items.
-		For Each vm In VmList.Where(Function(x) x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.WasAddedOrModifiedOrDeleted(ObjectStateAction)).ToList
+		For Each vm In VmList.Where(Function(x) x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.IsUpdateRequired(ObjectStateAction)).ToList
 			vm.ItemModel.AcceptAllChanges()
 			If vm.ItemModel.ObjectState = DataEnums.ObjectStateEnum.Deleted Then
 				' The loop walks a ToList copy, so removing from VmList here does not break

@@ -102,9 +102,9 @@ Partial Public Class DiaryViewModelCollection
             Dim lPupilDiaryList As List(Of LKDiaryModel) = lLoadResult.ModelList.Where(Function(x) x.ContactCategory = 16 OrElse x.ContactCategory = 8).OrderBy(Function(x) x.StartDateTime).ToList
 
             For Each mDiaryModel In lPupilDiaryList
-                ' Entries whose ServerId is already in VmList are skipped, so loading a month
+                ' Entries whose DiaryID is already in VmList are skipped, so loading a month
                 ' twice or overlapping lookups never duplicate a diary.
-                Dim lDiaryVM = VmList.Where(Function(x) x.ServerId = mDiaryModel.ServerId).FirstOrDefault
+                Dim lDiaryVM = VmList.Where(Function(x) x.DiaryID = mDiaryModel.DiaryID).FirstOrDefault
 
                 If lDiaryVM Is Nothing Then
                     Dim lLKDiaryVM As New LKDiaryViewModel With {.LKDiaryModel = mDiaryModel}
@@ -144,7 +144,7 @@ Partial Public Class DiaryViewModelCollection
                 Return lResult
             End If
             For Each mDiaryModel In lLoadResult.ModelList.OrderBy(Function(x) x.StartDateTime)
-                Dim lDiaryVM = VmList.Where(Function(x) x.ServerId = mDiaryModel.ServerId).FirstOrDefault
+                Dim lDiaryVM = VmList.Where(Function(x) x.DiaryID = mDiaryModel.DiaryID).FirstOrDefault
 
                 If lDiaryVM Is Nothing Then
                     Dim lLKDiaryVM As New LKDiaryViewModel With {.LKDiaryModel = mDiaryModel}

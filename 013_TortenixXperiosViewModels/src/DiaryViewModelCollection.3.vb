@@ -23,10 +23,10 @@ Inherits ListBaseViewModelCollection(Of DiaryViewModel)
             ' existing entries stay as they were.
             If Reply.Success = False Then Return Reply.ToServerReplyContext()
             For Each Model As LKDiaryModel In Reply.ModelList
-                ' Duplicates are skipped only when appending, matched on Identifier. Each check
+                ' Duplicates are skipped only when appending, matched on DiaryID. Each check
                 ' scans the whole list, and DirectCast throws if a list item is not a
                 ' DiaryViewModel.
-                If ClearList = False AndAlso Me.VmList.Any(Function(Vm) DirectCast(Vm, DiaryViewModel).Identifier = Model.Identifier) Then Continue For
+                If ClearList = False AndAlso Me.VmList.Any(Function(Vm) DirectCast(Vm, DiaryViewModel).DiaryID = Model.DiaryID) Then Continue For
                 ' Entries are loaded one at a time, each awaited before the next starts.
                 Await New DiaryViewModel(Me, True, Nothing, New LKDiaryViewModel With {.LKDiaryModel = Model}, False).InitialiseDataloadAsync
             Next
@@ -45,7 +45,7 @@ Inherits ListBaseViewModelCollection(Of DiaryViewModel)
             Dim Reply As ServerLKModelListReplyContext(Of LKDiaryModel) = Await P.DiaryLookupByAssessmentAsync(Assessment)
             If Reply.Success = False Then Return Reply.ToServerReplyContext()
             For Each Model As LKDiaryModel In Reply.ModelList
-                If ClearList = False AndAlso Me.VmList.Any(Function(Vm) DirectCast(Vm, DiaryViewModel).Identifier = Model.Identifier) Then Continue For
+                If ClearList = False AndAlso Me.VmList.Any(Function(Vm) DirectCast(Vm, DiaryViewModel).DiaryID = Model.DiaryID) Then Continue For
                 Await New DiaryViewModel(Me, True, Nothing, New LKDiaryViewModel With {.LKDiaryModel = Model}, False).InitialiseDataloadAsync
             Next
         End Using
@@ -63,7 +63,7 @@ Inherits ListBaseViewModelCollection(Of DiaryViewModel)
             Dim Reply As ServerLKModelListReplyContext(Of LKDiaryModel) = Await P.DiaryLookupByCentreIDAsync(CentreID)
             If Reply.Success = False Then Return Reply.ToServerReplyContext()
             For Each Model As LKDiaryModel In Reply.ModelList
-                If ClearList = False AndAlso Me.VmList.Any(Function(Vm) DirectCast(Vm, DiaryViewModel).Identifier = Model.Identifier) Then Continue For
+                If ClearList = False AndAlso Me.VmList.Any(Function(Vm) DirectCast(Vm, DiaryViewModel).DiaryID = Model.DiaryID) Then Continue For
                 Await New DiaryViewModel(Me, True, Nothing, New LKDiaryViewModel With {.LKDiaryModel = Model}, False).InitialiseDataloadAsync
             Next
         End Using
@@ -81,7 +81,7 @@ Inherits ListBaseViewModelCollection(Of DiaryViewModel)
             Dim Reply As ServerLKModelListReplyContext(Of LKDiaryModel) = Await P.DiaryLookupByConsultationEventBookingAsync(ConsultationEventBooking)
             If Reply.Success = False Then Return Reply.ToServerReplyContext()
             For Each Model As LKDiaryModel In Reply.ModelList
-                If ClearList = False AndAlso Me.VmList.Any(Function(Vm) DirectCast(Vm, DiaryViewModel).Identifier = Model.Identifier) Then Continue For
+                If ClearList = False AndAlso Me.VmList.Any(Function(Vm) DirectCast(Vm, DiaryViewModel).DiaryID = Model.DiaryID) Then Continue For
                 Await New DiaryViewModel(Me, True, Nothing, New LKDiaryViewModel With {.LKDiaryModel = Model}, False).InitialiseDataloadAsync
             Next
         End Using

@@ -28,7 +28,7 @@ Partial Public Class DiaryViewModelCollection
         'Proceed with processing
         For Each ItemModel As Models.LKDiaryModel In Reply.ModelList
             'Check for duplicates, only add new ones
-            If ClearList = False AndAlso VmList.Any(Function(Vm) Vm.PrimaryKey = ItemModel.DiaryID) Then Continue For
+            If ClearList = False AndAlso VmList.Any(Function(Vm) Vm.DiaryID = ItemModel.DiaryID) Then Continue For
             'OK to proceed with adding
             Dim Lookup As New LKDiaryViewModel With {.LKDiaryModel = ItemModel}
             ' Each item's data load is awaited before the next item starts, so the total time
@@ -63,7 +63,7 @@ Partial Public Class DiaryViewModelCollection
         'Proceed with processing
         For Each ItemModel As Models.LKDiaryModel In Reply.ModelList
             'Check for duplicates, only add new ones
-            If ClearList = False AndAlso VmList.Any(Function(Vm) Vm.PrimaryKey = ItemModel.DiaryID) Then Continue For
+            If ClearList = False AndAlso VmList.Any(Function(Vm) Vm.DiaryID = ItemModel.DiaryID) Then Continue For
             'OK to proceed with adding
             Dim Lookup As New LKDiaryViewModel With {.LKDiaryModel = ItemModel}
             ' Initialisation runs one item at a time. Entries whose DiaryID is already in the
@@ -97,7 +97,7 @@ Partial Public Class DiaryViewModelCollection
         'Proceed with processing
         For Each ItemModel As Models.LKDiaryModel In Reply.ModelList
             'Check for duplicates, only add new ones
-            If ClearList = False AndAlso VmList.Any(Function(Vm) Vm.PrimaryKey = ItemModel.DiaryID) Then Continue For
+            If ClearList = False AndAlso VmList.Any(Function(Vm) Vm.DiaryID = ItemModel.DiaryID) Then Continue For
             'OK to proceed with adding
             Dim Lookup As New LKDiaryViewModel With {.LKDiaryModel = ItemModel}
             ' Items are initialised one after another. The duplicate check above applies only
@@ -131,7 +131,7 @@ Partial Public Class DiaryViewModelCollection
         'Proceed with processing
         For Each ItemModel As Models.LKDiaryModel In Reply.ModelList
             'Check for duplicates, only add new ones
-            If ClearList = False AndAlso VmList.Any(Function(Vm) Vm.PrimaryKey = ItemModel.DiaryID) Then Continue For
+            If ClearList = False AndAlso VmList.Any(Function(Vm) Vm.DiaryID = ItemModel.DiaryID) Then Continue For
             'OK to proceed with adding
             Dim Lookup As New LKDiaryViewModel With {.LKDiaryModel = ItemModel}
             ' Each new view model finishes its data load before the next one is created.

@@ -791,7 +791,7 @@ Partial Public Class GroupViewModel
             ' address}/Registration/Booking/{CustomerNo}?c={GroupID}&v=4. The portal address
             ' depends on the live or test setting and on the customer prefix. CurrentCustomerModel
             ' must be set before this is read.
-            Return $"{Models.WebPortal.WebPortalAddress(DataProxy.ProxyHelper.LiveOrTest(), XperiosViewModel.CurrentCustomerModel.CustomerPrefix)}/Registration/Booking/{XperiosViewModel.CurrentCustomerModel.CustomerNo}?c={Me.GroupID.ToString}&v=4"
+            Return $"{Models.WebPortal.WebPortalAddress(ProxyHelper.LiveOrTest(), XperiosViewModel.CurrentCustomerModel.CustomerPrefix)}/Registration/Booking/{XperiosViewModel.CurrentCustomerModel.CustomerNo}?c={Me.GroupID.ToString}&v=4"
         End Get
     End Property
 
@@ -812,7 +812,7 @@ Partial Public Class GroupViewModel
                     Me.RaisePropertyChanged("FilterOn")
                     ' Runs only after a real change, and only once the FilterOn notification has
                     ' been raised.
-                    Call ViewModels.ToolbarCoordinator.RefreshToolbarOnce()
+                    Call ToolbarCoordinator.RefreshToolbarOnce()
                 End If
             End If
         End Set
@@ -851,7 +851,7 @@ Partial Public Class GroupViewModel
                 ' and sorted by SubjectDsc. Example: if Violin, Cello and Piano are available and
                 ' Violin is already on the group, the result is Cello, Piano. A new list is built
                 ' on every read.
-                Return Me.AvailableSubjectLK.Where(Function(c) Not Me.GroupSubjectViewModelCollection.Any(Function(d) d.SubjectID = c.DataItem.SubjectID)).OrderBy(Function(e) e.SubjectDsc).ToList
+                Return Me.AvailableSubjectLK.Where(Function(c) Not Me.GroupSubjectViewModelCollection.VmList.Any(Function(d) d.SubjectID = c.DataItem.SubjectID)).OrderBy(Function(e) e.SubjectDsc).ToList
             End If
             ' Returns Nothing, not an empty list, until both the available subjects and the
             ' group's subjects are loaded.
@@ -877,17 +877,6 @@ Partial Public Class GroupViewModel
         Set(ByVal value As LKSubjectViewModel)
             If Me.ChangePropertyValue(m_SelectedLKSubjectViewModel, value) Then
                 Me.RaisePropertyChanged("SelectedLKSubjectViewModel")
-            End If
-        End Set
-    End Property
-
-    Public Property StatisticsViewModel As AgeGroupStatisticsListViewModel
-        Get
-            Return m_StatisticsViewModel
-        End Get
-        Set(ByVal value As AgeGroupStatisticsListViewModel)
-            If Me.ChangePropertyValue(m_StatisticsViewModel, value) Then
-                Me.RaisePropertyChanged("StatisticsViewModel")
             End If
         End Set
     End Property
@@ -1005,7 +994,7 @@ Partial Public Class GroupViewModel
                 If Me.PupilActivityViewModelCollection IsNot Nothing Then
                     Me.DefineSelectedMember()
 
-                    Call ViewModels.ToolbarCoordinator.RefreshToolbarOnce()
+                    Call ToolbarCoordinator.RefreshToolbarOnce()
                 End If
             End If
         End Set

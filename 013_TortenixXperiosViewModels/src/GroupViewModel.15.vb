@@ -208,7 +208,7 @@ Partial Public Class GroupViewModel
         Me.DiaryViewModelCollection = New DiaryViewModelCollection(Me, Me, False) With {.RefreshToolBarOnSelectionChanged = False}
         ' ScheduleOwnerName and ScheduleOwnerID are copied from DisplayName and GroupID as
         ' they stand at initialisation; this class does not update them afterwards.
-        Me.ActivityPlanViewModelCollection = New ActivityPlanViewModelCollection(Me, Me, False) With {.ScheduleOwnerName = Me.DisplayName, .ScheduleOwnerID = Me.GroupID, .ScheduleOwnerType = ScheduleOwnerTypeEnum.Group}
+        Me.ActivityPlanViewModelCollection = New ActivityPlanViewModelCollection(Me, Me, False) With {.ScheduleOwnerName = Me.DisplayName, .ScheduleOwnerID = Me.GroupID, .ScheduleOwnerType = XperiosEnums.ScheduleOwnerTypeEnum.Group}
         Me.MembersSelectedTabIndex = 0
         MyBase.InitialiseViewModel()
         ' Set after the base initialisation, so subject selections on this collection are
@@ -338,12 +338,12 @@ Partial Public Class GroupViewModel
                 ' Archived entries are always dropped. Each entry is cast through Object to
                 ' the lookup's interface; an entry that does not implement it throws
                 ' InvalidCastException.
-                Return LKList.Where(Function(x) x.Archive = False AndAlso CType(CType(x, Object), ILKServiceTypeViewModel).ServiceTypeCategory = ServiceTypeCategorySetEnum.Group).ToList
+                Return LKList.Where(Function(x) x.Archive = False AndAlso CType(CType(x, Object), ILKServiceTypeViewModel).ServiceTypeCategory = ServiceTypeCategoryEnum.Group).ToList
             Case "ActivityRate"
                 ' Only activity rates of type "G" are offered for a group.
                 Return LKList.Where(Function(x) x.Archive = False AndAlso CType(CType(x, Object), ILKActivityRateViewModel).ActivityRateType = "G").ToList
             Case "TortenixForm"
-                Return LKList.Where(Function(x) x.Archive = False AndAlso CType(CType(x, Object), ILKTortenixFormViewModel).TortenixFormType = TortenixFormRootEnum.Groups).ToList
+                Return LKList.Where(Function(x) x.Archive = False AndAlso CType(CType(x, Object), ILKTortenixFormViewModel).TortenixFormType = TortenixFormTypeEnum.GroupApplication).ToList
             Case Else
                 Return MyBase.FilterLookup(LKName, LKList)
         End Select
@@ -402,11 +402,11 @@ Partial Public Class GroupViewModel
         End Select
     End Function
 
-    Public Overrides Function GetAvailableLK(Of ListType As LookupBaseModel)() As System.Collections.Generic.IEnumerable(Of ListType)
+    Public Overrides Function GetAvailableLK(Of ListType As ILKBaseViewModel)() As System.Collections.Generic.IEnumerable(Of ListType)
         ' Only the service type lookup is narrowed here, to Group-category entries; every
         ' other list type, or a ServiceTypeLK that is Nothing, gets Nothing.
         If GetType(ListType) Is GetType(LKServiceTypeViewModel) AndAlso Me.ServiceTypeLK IsNot Nothing Then
-            Return Me.ServiceTypeLK.Where(Function(x) x.ServiceTypeCategory = ServiceTypeCategorySetEnum.Group).ToList
+            Return Me.ServiceTypeLK.Where(Function(x) x.ServiceTypeCategory = ServiceTypeCategoryEnum.Group).ToList
         Else
             Return Nothing
         End If
@@ -426,7 +426,7 @@ Partial Public Class GroupViewModel
         ' merged into that list in the order pupil activity, ledger, activity plan.
         MyBase.DefineMenuToolBar()
 
-        XperiosViewModel.MergeToolbars(Me.ToolBarItems, Me.PupilActivityViewModelCollection.DefinePupilActivityMenuToolBar(ServiceTypeModel.ServiceTypeCategorySetEnum.Groups, True))
+        XperiosViewModel.MergeToolbars(Me.ToolBarItems, Me.PupilActivityViewModelCollection.DefinePupilActivityMenuToolBar(ServiceTypeModel.ServiceTypeCategorySetEnum.Group, True))
 
         XperiosViewModel.MergeToolbars(Me.ToolBarItems, Me.ContactLedgerViewModelCollection.DefineMenuToolBar)
 
@@ -492,15 +492,15 @@ Partial Public Class GroupViewModel
         ' When the current sub-list has no selection, its first item is selected; an empty
         ' list leaves the selection Nothing.
         Select Case Me.MembersSelectedTabIndex
-            Case LKGroupMemberViewModel.MemberType.Member
+            Case MembersTabIndexEnum.tabCurrent
                 If Me.PupilActivityViewModelCollection.CurrentListSelectedItem Is Nothing Then
                     Me.PupilActivityViewModelCollection.CurrentListSelectedItem = Me.PupilActivityViewModelCollection.VmFilteredList.FirstOrDefault
                 End If
-            Case LKGroupMemberViewModel.MemberType.Alumni
+            Case MembersTabIndexEnum.tabAlumni
                 If Me.PupilActivityViewModelCollection.AlumniGroupMemberListSelectedItem Is Nothing Then
                     Me.PupilActivityViewModelCollection.AlumniGroupMemberListSelectedItem = Me.PupilActivityViewModelCollection.AlumniList.FirstOrDefault
                 End If
-            Case LKGroupMemberViewModel.MemberType.Waiting
+            Case MembersTabIndexEnum.tabWaiting
                 If Me.PupilActivityViewModelCollection.WaitingGroupMemberListSelectedItem Is Nothing Then
                     Me.PupilActivityViewModelCollection.WaitingGroupMemberListSelectedItem = Me.PupilActivityViewModelCollection.WaitingList.FirstOrDefault
                 End If

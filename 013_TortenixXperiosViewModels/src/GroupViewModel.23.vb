@@ -15,6 +15,9 @@ Partial Public Class GroupViewModel
     Public Enum ActivityTabIndexEnum
         tabSchedule
         tabDiary
+        ' The names the tab tests use.
+        Schedule = tabSchedule
+        Diary = tabDiary
     End Enum
 
     ''' <summary>
@@ -29,6 +32,11 @@ Partial Public Class GroupViewModel
         tabCatalogue
         tabSubjects
         tabEvidence
+        ' The names the tab tests use.
+        Detail = tabDetail
+        Members = tabMembers
+        Activity = tabActivity
+        Catalogue = tabCatalogue
     End Enum
 
     Public Enum VMGroupListLookupEnum

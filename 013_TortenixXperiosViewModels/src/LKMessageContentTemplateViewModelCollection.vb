@@ -92,12 +92,8 @@ Public Class LKMessageContentTemplateViewModelCollection
 
     Public ReadOnly Property AvailableMessageContentCategoryEnums As IEnumerable(Of KeyValuePair(Of MessageContentTemplateModel.MessageContentCategoryEnum, String))
         Get
-            ' SystemSettings offers only the two system-setting message categories. Every other
-            ' usage offers the full list. All lists are sorted by display text.
+            ' Every usage offers the full list, sorted by display text.
             Select Case Usage
-                Case UsageEnum.SystemSettings
-                    Dim lstMessageContentCategory = CoreFunctions.GetEnumList(Of MessageContentTemplateModel.MessageContentCategoryEnum)()
-                    Return lstMessageContentCategory.Where(Function(x) x.Key = MessageContentTemplateModel.MessageContentCategoryEnum.SystemSettingAppointmentMessage OrElse x.Key = MessageContentTemplateModel.MessageContentCategoryEnum.SystemSettingReminderMessage).OrderBy(Function(x) x.Value)
                 Case UsageEnum.ServiceType
                     Dim lstMessageContentCategory = CoreFunctions.GetEnumList(Of MessageContentTemplateModel.MessageContentCategoryEnum)()
                     Return lstMessageContentCategory.OrderBy(Function(x) x.Value)
@@ -144,69 +140,13 @@ Public Class LKMessageContentTemplateViewModelCollection
             Return m_ServiceTypeCategory
         End Get
         Set(value As ServiceTypeModel.ServiceTypeCategoryEnum)
-            ' FilterMessageContentCategory1 and 2 depend on this value, so a change reloads the
-            ' lookup and moves the selection to the first matching template.
+            ' A change reloads the lookup and moves the selection to the first matching template.
             If ChangePropertyValue(m_ServiceTypeCategory, value) Then
                 RaisePropertyChanged("ServiceTypeCategory")
                 RefreshLookupList()
                 Me.CurrentLKModel = VMFilteredLK.FirstOrDefault
             End If
         End Set
-    End Property
-
-    ''' <summary>
-    ''' This is the primary template category for the selected service category. Several storage
-    ''' movements share StockMovement, and Aktenanlage and Auftrag share NewFolderService.
-    ''' </summary>
-    Public ReadOnly Property FilterMessageContentCategory1 As MessageContentTemplateModel.MessageContentCategoryEnum
-        Get
-            Select Case ServiceTypeCategory
-                Case ServiceTypeModel.ServiceTypeCategoryEnum.Anderes
-                    Return MessageContentTemplateModel.MessageContentCategoryEnum.Order
-                Case ServiceTypeModel.ServiceTypeCategoryEnum.Einlagerung,
-                     ServiceTypeModel.ServiceTypeCategoryEnum.Auslagerung,
-                     ServiceTypeModel.ServiceTypeCategoryEnum.Einschließung,
-                     ServiceTypeModel.ServiceTypeCategoryEnum.Ausschließung,
-                     ServiceTypeModel.ServiceTypeCategoryEnum.InOutlagerung
-                    Return MessageContentTemplateModel.MessageContentCategoryEnum.StockMovement
-                Case ServiceTypeModel.ServiceTypeCategoryEnum.Hauslieferung
-                    Return MessageContentTemplateModel.MessageContentCategoryEnum.DeliveryMovement
-                Case ServiceTypeModel.ServiceTypeCategoryEnum.Vernichtung
-                    Return MessageContentTemplateModel.MessageContentCategoryEnum.DestructionOfFiles
-                Case ServiceTypeModel.ServiceTypeCategoryEnum.Vermietung
-                    Return MessageContentTemplateModel.MessageContentCategoryEnum.RentalAgreement
-                Case ServiceTypeModel.ServiceTypeCategoryEnum.Dokumentenversendung
-                    Return MessageContentTemplateModel.MessageContentCategoryEnum.ArchivingOfDocuments
-                Case ServiceTypeModel.ServiceTypeCategoryEnum.Aktenanlage,
-                     ServiceTypeModel.ServiceTypeCategoryEnum.Auftrag
-                    Return MessageContentTemplateModel.MessageContentCategoryEnum.NewFolderService
-                Case ServiceTypeModel.ServiceTypeCategoryEnum.Kurier
-                    Return MessageContentTemplateModel.MessageContentCategoryEnum.CourierMovement
-                Case Else
-                    Return MessageContentTemplateModel.MessageContentCategoryEnum.None
-            End Select
-        End Get
-    End Property
-
-    ''' <summary>
-    ''' This is the secondary category, RentOfFolders, for storage movements, rental and document
-    ''' dispatch. All other service categories return None.
-    ''' </summary>
-    Public ReadOnly Property FilterMessageContentCategory2 As MessageContentTemplateModel.MessageContentCategoryEnum
-        Get
-            Select Case ServiceTypeCategory
-                Case ServiceTypeModel.ServiceTypeCategoryEnum.Einlagerung,
-                     ServiceTypeModel.ServiceTypeCategoryEnum.Auslagerung,
-                     ServiceTypeModel.ServiceTypeCategoryEnum.Vermietung,
-                     ServiceTypeModel.ServiceTypeCategoryEnum.Dokumentenversendung,
-                     ServiceTypeModel.ServiceTypeCategoryEnum.Einschließung,
-                     ServiceTypeModel.ServiceTypeCategoryEnum.Ausschließung,
-                     ServiceTypeModel.ServiceTypeCategoryEnum.InOutlagerung
-                    Return MessageContentTemplateModel.MessageContentCategoryEnum.RentOfFolders
-                Case Else
-                    Return MessageContentTemplateModel.MessageContentCategoryEnum.None
-            End Select
-        End Get
     End Property
 
 
@@ -233,11 +173,7 @@ Public Class LKMessageContentTemplateViewModelCollection
                 Return From x In lstModel Where x.MessageContentTemplateDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso x.OverrideType = 1 Order By x.MessageContentTemplateDsc
 
             Case UsageEnum.ServiceType
-                ' A template matches if its category equals either mapped category that is not
-                ' None. For example, Vermietung accepts RentalAgreement or RentOfFolders, Kurier
-                ' accepts only CourierMovement, and an unmapped service category maps both to
-                ' None, so nothing matches.
-                Return From x In lstModel Where x.MessageContentTemplateDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso x.OverrideType = 2 AndAlso ((x.MessageContentCategory = FilterMessageContentCategory1 AndAlso FilterMessageContentCategory1 <> MessageContentTemplateModel.MessageContentCategoryEnum.None) OrElse (x.MessageContentCategory = FilterMessageContentCategory2 AndAlso FilterMessageContentCategory2 <> MessageContentTemplateModel.MessageContentCategoryEnum.None)) Order By x.MessageContentTemplateDsc
+                Return From x In lstModel Where x.MessageContentTemplateDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso x.OverrideType = 2 Order By x.MessageContentTemplateDsc
             Case Else
                 If XperiosViewModel.CurrentCustomerModel.IsMasterDatabase Then
                     Return From x In lstModel Where x.MessageContentTemplateDsc.ToLower.StartsWith(LKFilter.ToLower) Order By x.MessageContentTemplateDsc

@@ -29,7 +29,7 @@ Partial Public Class StudyMemberViewModel
                     ' The started task is not awaited here, so the getter never waits for the load
                     ' and sees no exception from it. Anything that needs the loaded pupil must
                     ' call EnsurePupilID_PupilLKLoadedAsync itself.
-                    Task.Run(Async Function() Await EnsurePupilID_PupilLKLoadedAsync())
+                    Task.Run(Function() EnsurePupilID_PupilLKLoadedAsync())
                 End If
             Else
                 ' With no PupilID the cache is cleared. A later PupilID can then never be shown

@@ -7,12 +7,6 @@ Imports Tortenix.Xperios.DataProxy
 Public Partial Class StudyMemberViewModel
     Implements ITaskPanelViewModel
 
-    Private Shared gTaskPanelDefinition As TaskPanelDefinition
-    Private Shared gStudyMemberTaskGroup As TaskGroup
-    Private Shared gStudyMemberReportsTaskGroup As TaskGroup
-    Private Shared gCreateSendSubscriptionTasks As List(Of TaskDefinition(Of StudyMemberViewModel))
-    Private Shared gReportsTasks As List(Of TaskDefinition(Of StudyMemberViewModel))
-    Private Shared gOnlineClassesTasks As List(Of TaskDefinition(Of StudyMemberViewModel))
 
 #Region " Controls "
 
@@ -28,10 +22,6 @@ Public Partial Class StudyMemberViewModel
 
 #Region " Validation "
 
-    Protected Function MyValidate(errorList As List(Of String), checkOtherObjects As Boolean) As Boolean
-
-        Return MyBase.MyValidate(errorList, checkOtherObjects)
-    End Function
 
 
 #End Region

@@ -224,9 +224,9 @@ Public Partial Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
                         Case TortenixCoreEnums.ViewModeEnum.ViewMode
-                            ' The Integer value is compared with the enum. A category of NotSet
+                            ' The Integer value is compared with the enum. A category of None
                             ' counts as empty, so read-only view hides it like a blank text field.
-                            If Me.Booker_ContactCategory = ContactModel.ContactCategoryEnum.NotSet Then Return False Else Return True
+                            If Me.Booker_ContactCategory = ContactModel.ContactCategoryEnum.None Then Return False Else Return True
                         Case Else
                             Return True
                     End Select

@@ -22,7 +22,7 @@ Public Partial Class TuitionApplicantViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case PX_LibDataAccess.DA_ViewMode.Browse
+                        Case TortenixCoreEnums.ViewModeEnum.Browse
                             'If filtering allow no value
                             If HireID_ServiceTypeDsc = "" Then
                                 'Browse mode, no value
@@ -117,7 +117,7 @@ Public Partial Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
                         ' A Guid? counts as empty only when it has no value.
-                        Case PX_LibDataAccess.DA_ViewMode.Browse
+                        Case TortenixCoreEnums.ViewModeEnum.Browse
                             'If filtering allow no value
                             If Not HireID_ProgressedTo.HasValue Then
                                 'Browse mode, no value
@@ -162,7 +162,7 @@ Public Partial Class TuitionApplicantViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case PX_LibDataAccess.DA_ViewMode.Browse
+                        Case TortenixCoreEnums.ViewModeEnum.Browse
                             'If filtering allow no value
                             If Not HireID_ProgressedFrom.HasValue Then
                                 'Browse mode, no value
@@ -227,7 +227,7 @@ Public Partial Class TuitionApplicantViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case PX_LibDataAccess.DA_ViewMode.Browse
+                        Case TortenixCoreEnums.ViewModeEnum.Browse
                             'If filtering allow no value
                             If Not HireID_ProgressedNotification.HasValue Then
                                 'Browse mode, no value
@@ -308,7 +308,7 @@ Public Partial Class TuitionApplicantViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case PX_LibDataAccess.DA_ViewMode.Browse
+                        Case TortenixCoreEnums.ViewModeEnum.Browse
                             'If filtering allow no value
                             If HireID_TuitionStatus = "" Then
                                 'Browse mode, no value
@@ -471,7 +471,7 @@ Public Partial Class TuitionApplicantViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case PX_LibDataAccess.DA_ViewMode.Browse
+                        Case TortenixCoreEnums.ViewModeEnum.Browse
                             'If filtering allow no value
                             If Not HireID_DepositDate.HasValue Then
                                 'Browse mode, no value
@@ -532,7 +532,7 @@ Public Partial Class TuitionApplicantViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case PX_LibDataAccess.DA_ViewMode.Browse
+                        Case TortenixCoreEnums.ViewModeEnum.Browse
                             'If filtering allow no value
                             If HireID_DepositHeld = 0 Then
                                 'Browse mode, no value
@@ -580,7 +580,7 @@ Public Partial Class TuitionApplicantViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case PX_LibDataAccess.DA_ViewMode.Browse
+                        Case TortenixCoreEnums.ViewModeEnum.Browse
                             'If filtering allow no value
                             If InterestSource_InterestSourceDsc = "" Then
                                 'Browse mode, no value
@@ -657,7 +657,7 @@ Public Partial Class TuitionApplicantViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case PX_LibDataAccess.DA_ViewMode.Browse
+                        Case TortenixCoreEnums.ViewModeEnum.Browse
                             'If filtering allow no value
                             If LeaveReason_LeaveReasonDsc = "" Then
                                 'Browse mode, no value

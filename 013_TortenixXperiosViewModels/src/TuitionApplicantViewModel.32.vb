@@ -67,7 +67,7 @@ Partial Public Class TuitionApplicantViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case VelneNor.SDKCore.Framework.Objects.ListViewModes.Display
+                        Case TortenixCoreEnums.ViewModeEnum.Display
                             ' Comparing a Single with Nothing compares it with 0. In Display mode
                             ' this hides a zero discount as well as a missing lookup. In every
                             ' other view mode the field is shown so a value can be entered.
@@ -121,7 +121,7 @@ Partial Public Class TuitionApplicantViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case VelneNor.SDKCore.Framework.Objects.ListViewModes.Display
+                        Case TortenixCoreEnums.ViewModeEnum.Display
                             ' In Display mode a maximum of 0 is hidden the same way as a missing
                             ' lookup. In other modes the field always shows.
                             If ServiceType_MultiActivityDiscountMaxNo = Nothing Then Return False
@@ -405,7 +405,7 @@ Partial Public Class TuitionApplicantViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case VelneNor.SDKCore.Framework.Objects.ListViewModes.Display
+                        Case TortenixCoreEnums.ViewModeEnum.Display
                             ' Display mode hides the field both when the lookup is missing and
                             ' when no resource type is set. Both cases give HasValue = False.
                             If ServiceType_ResourceServiceType.HasValue Then
@@ -464,7 +464,7 @@ Partial Public Class TuitionApplicantViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case VelneNor.SDKCore.Framework.Objects.ListViewModes.Display
+                        Case TortenixCoreEnums.ViewModeEnum.Display
                             ' VB string equality treats Nothing as an empty string. This one test
                             ' therefore hides both a missing lookup and a blank text in Display
                             ' mode, with no separate null check.
@@ -514,7 +514,7 @@ Partial Public Class TuitionApplicantViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case VelneNor.SDKCore.Framework.Objects.ListViewModes.Display
+                        Case TortenixCoreEnums.ViewModeEnum.Display
                             ' As with the assignment info, both a missing lookup and an empty text
                             ' hide the field in Display mode.
                             If ServiceType_ApplicationText = "" Then Return False
@@ -563,7 +563,7 @@ Partial Public Class TuitionApplicantViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case VelneNor.SDKCore.Framework.Objects.ListViewModes.Display
+                        Case TortenixCoreEnums.ViewModeEnum.Display
                             ' Both a null and an empty accepted text hide the field in Display
                             ' mode.
                             If ServiceType_AcceptedText = "" Then Return False
@@ -612,7 +612,7 @@ Partial Public Class TuitionApplicantViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case VelneNor.SDKCore.Framework.Objects.ListViewModes.Display
+                        Case TortenixCoreEnums.ViewModeEnum.Display
                             ' Both a null and an empty offer acceptance info hide the field in
                             ' Display mode.
                             If ServiceType_OfferAcceptanceInfo = "" Then Return False
@@ -661,7 +661,7 @@ Partial Public Class TuitionApplicantViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case VelneNor.SDKCore.Framework.Objects.ListViewModes.Display
+                        Case TortenixCoreEnums.ViewModeEnum.Display
                             ' Both a null and an empty withdrawal email text hide the field in
                             ' Display mode. This rule is independent of the SendWithdrawalEmail
                             ' flag.
@@ -939,7 +939,7 @@ Partial Public Class TuitionApplicantViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case VelneNor.SDKCore.Framework.Objects.ListViewModes.Display
+                        Case TortenixCoreEnums.ViewModeEnum.Display
                             ' In Display mode a reminder period of 0 is hidden the same way as a
                             ' missing lookup.
                             If ServiceType_ProgressActivitiesReminderPeriod = Nothing Then Return False

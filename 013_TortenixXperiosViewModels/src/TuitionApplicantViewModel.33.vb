@@ -22,7 +22,7 @@ Partial Public Class TuitionApplicantViewModel
                 ' ASAP, then half term, then term. For example, ASAP plus Term gives "Start ASAP
                 ' And Start Next Term", and a value with none of the three bits set gives an empty
                 ' string.
-                If (Me.ServiceType_StartDateOption And Enums.Tuition.ServiceTypeStartDateOption.ASAP) <> 0 Then
+                If (Me.ServiceType_StartDateOption And ServiceTypeModel.StartDateOptionEnum.StartASAP) <> 0 Then
                     ' The separator is added only when text is already present, so the first name
                     ' never gets a leading " And ". The same check repeats before each later name,
                     ' so any subset of the flags joins correctly.
@@ -31,7 +31,7 @@ Partial Public Class TuitionApplicantViewModel
                     End If
                     rc &= "Start ASAP"
                 End If
-                If (Me.ServiceType_StartDateOption And Enums.Tuition.ServiceTypeStartDateOption.HalfTerm) <> 0 Then
+                If (Me.ServiceType_StartDateOption And ServiceTypeModel.StartDateOptionEnum.StartNextHalfTerm) <> 0 Then
                     If rc <> "" Then
                         rc &= " And "
                     End If
@@ -40,7 +40,7 @@ Partial Public Class TuitionApplicantViewModel
                     ' not follow the enum member names.
                     rc &= "Start of Term or Half Term"
                 End If
-                If (Me.ServiceType_StartDateOption And Enums.Tuition.ServiceTypeStartDateOption.Term) <> 0 Then
+                If (Me.ServiceType_StartDateOption And ServiceTypeModel.StartDateOptionEnum.StartNextTerm) <> 0 Then
                     If rc <> "" Then
                         rc &= " And "
                     End If

@@ -15,30 +15,30 @@ Partial Public Class TuitionApplicantViewModel
     ''' missing ItemModel. An entry without an ItemModel counts as not deleted and is kept.
     ''' </summary>
     Private Function filterFirstTerm(x As Xperios.ViewModels.DiaryViewModel) As Boolean
-        Return CBool(x.ActivityPlanYear = Me.ActivityPlanYearViewModel.ActivityPlanYear And x.AcademicYearTerm = Me.ActivityPlanYearViewModel.LKAcademicYearTerm1ViewModel.ID And (x.Owner = Xperios.Models.DiaryOwnerEnum.TuitionApplicant) And (x.ItemModel Is Nothing OrElse Not x.ItemModel.IsDeleted()))
+        Return CBool(x.ActivityPlanYear = Me.ActivityPlanYearViewModel.ActivityPlanYear And x.AcademicYearTerm = Me.ActivityPlanYearViewModel.LKAcademicYearTerm1ViewModel.ID And (x.Owner = Me.TuitionApplicant) And (x.ItemModel Is Nothing OrElse Not x.ItemModel.IsDeleted()))
     End Function
 
     ''' <summary>
     ''' Same as the first-term filter, but matched against term 2.
     ''' </summary>
     Private Function filterSecondTerm(x As Xperios.ViewModels.DiaryViewModel) As Boolean
-        Return CBool(x.ActivityPlanYear = Me.ActivityPlanYearViewModel.ActivityPlanYear And x.AcademicYearTerm = Me.ActivityPlanYearViewModel.LKAcademicYearTerm2ViewModel.ID And (x.Owner = Xperios.Models.DiaryOwnerEnum.TuitionApplicant) And (x.ItemModel Is Nothing OrElse Not x.ItemModel.IsDeleted()))
+        Return CBool(x.ActivityPlanYear = Me.ActivityPlanYearViewModel.ActivityPlanYear And x.AcademicYearTerm = Me.ActivityPlanYearViewModel.LKAcademicYearTerm2ViewModel.ID And (x.Owner = Me.TuitionApplicant) And (x.ItemModel Is Nothing OrElse Not x.ItemModel.IsDeleted()))
     End Function
 
     Private Function filterThirdTerm(x As Xperios.ViewModels.DiaryViewModel) As Boolean
-        Return CBool(x.ActivityPlanYear = Me.ActivityPlanYearViewModel.ActivityPlanYear And x.AcademicYearTerm = Me.ActivityPlanYearViewModel.LKAcademicYearTerm3ViewModel.ID And (x.Owner = Xperios.Models.DiaryOwnerEnum.TuitionApplicant) And (x.ItemModel Is Nothing OrElse Not x.ItemModel.IsDeleted()))
+        Return CBool(x.ActivityPlanYear = Me.ActivityPlanYearViewModel.ActivityPlanYear And x.AcademicYearTerm = Me.ActivityPlanYearViewModel.LKAcademicYearTerm3ViewModel.ID And (x.Owner = Me.TuitionApplicant) And (x.ItemModel Is Nothing OrElse Not x.ItemModel.IsDeleted()))
     End Function
 
     Private Function filterFourthTerm(x As Xperios.ViewModels.DiaryViewModel) As Boolean
-        Return CBool(x.ActivityPlanYear = Me.ActivityPlanYearViewModel.ActivityPlanYear And x.AcademicYearTerm = Me.ActivityPlanYearViewModel.LKAcademicYearTerm4ViewModel.ID And (x.Owner = Xperios.Models.DiaryOwnerEnum.TuitionApplicant) And (x.ItemModel Is Nothing OrElse Not x.ItemModel.IsDeleted()))
+        Return CBool(x.ActivityPlanYear = Me.ActivityPlanYearViewModel.ActivityPlanYear And x.AcademicYearTerm = Me.ActivityPlanYearViewModel.LKAcademicYearTerm4ViewModel.ID And (x.Owner = Me.TuitionApplicant) And (x.ItemModel Is Nothing OrElse Not x.ItemModel.IsDeleted()))
     End Function
 
     Private Function filterFifthTerm(x As Xperios.ViewModels.DiaryViewModel) As Boolean
-        Return CBool(x.ActivityPlanYear = Me.ActivityPlanYearViewModel.ActivityPlanYear And x.AcademicYearTerm = Me.ActivityPlanYearViewModel.LKAcademicYearTerm5ViewModel.ID And (x.Owner = Xperios.Models.DiaryOwnerEnum.TuitionApplicant) And (x.ItemModel Is Nothing OrElse Not x.ItemModel.IsDeleted()))
+        Return CBool(x.ActivityPlanYear = Me.ActivityPlanYearViewModel.ActivityPlanYear And x.AcademicYearTerm = Me.ActivityPlanYearViewModel.LKAcademicYearTerm5ViewModel.ID And (x.Owner = Me.TuitionApplicant) And (x.ItemModel Is Nothing OrElse Not x.ItemModel.IsDeleted()))
     End Function
 
     Private Function filterSixthTerm(x As Xperios.ViewModels.DiaryViewModel) As Boolean
-        Return CBool(x.ActivityPlanYear = Me.ActivityPlanYearViewModel.ActivityPlanYear And x.AcademicYearTerm = Me.ActivityPlanYearViewModel.LKAcademicYearTerm6ViewModel.ID And (x.Owner = Xperios.Models.DiaryOwnerEnum.TuitionApplicant) And (x.ItemModel Is Nothing OrElse Not x.ItemModel.IsDeleted()))
+        Return CBool(x.ActivityPlanYear = Me.ActivityPlanYearViewModel.ActivityPlanYear And x.AcademicYearTerm = Me.ActivityPlanYearViewModel.LKAcademicYearTerm6ViewModel.ID And (x.Owner = Me.TuitionApplicant) And (x.ItemModel Is Nothing OrElse Not x.ItemModel.IsDeleted()))
     End Function
 
     Private Function isTuitionApplicantLessons(x As Xperios.ViewModels.IPupilActivityViewModel) As Boolean
@@ -46,7 +46,7 @@ Partial Public Class TuitionApplicantViewModel
     End Function
 
     Private Function IsTuitionApplicant(x As Xperios.Models.LKDiaryModel) As Boolean
-        Return x.Owner = Xperios.Models.DiaryOwnerEnum.TuitionApplicant
+        Return x.Owner = Me.TuitionApplicant
     End Function
 
     ''' <summary>

@@ -47,10 +47,10 @@ Partial Public Class TuitionApplicantViewModel
                     Me.TeacherSummaryList = New List(Of Models.ITeacherSummary)
                     ' Diaries without an owner are skipped. An owner of several diaries gets one
                     ' entry per diary.
-                    For Each ownerDiary In diaryList.Where(Function(x) x.Owner IsNot Nothing)
+                    For Each ownerDiary In diaryList.Where(Function(x) x.Owner <> Guid.Empty)
 
                         Using contactPx As New ContactProxy
-                            Dim contactReply = Await contactPx.GetContactAsync(ownerDiary.Owner)
+                            Dim contactReply = Await contactPx.GetContactModelAsync(ownerDiary.Owner)
                             If Not contactReply.Success Then
                                 Return contactReply.ToServerReplyContext
                             End If
@@ -80,7 +80,7 @@ Partial Public Class TuitionApplicantViewModel
 
                         If Not Me.FinishDate.HasValue Then
                             ' With no finish date, the active diary that finishes earliest wins.
-                            diaryModel = applicantDiaryReply.ModelList.OrderBy(Function(x) x.FinishDateTime).Where(AddressOf Me.ApplicantActiveDiaryPredicate).FirstOrDefault
+                            diaryModel = applicantDiaryReply.ModelList.OrderBy(Function(x) DiaryFinishDateTime(x)).Where(AddressOf Me.ApplicantActiveDiaryPredicate).FirstOrDefault
                         Else
                             ' With a finish date, the matching diary that started latest wins.
                             diaryModel = applicantDiaryReply.ModelList.OrderByDescending(Function(x) x.StartDateTime).Where(AddressOf Me.ApplicantFinishDateDiaryPredicate).FirstOrDefault
@@ -103,13 +103,42 @@ Partial Public Class TuitionApplicantViewModel
         Return New ServerReplyContext
     End Function
 
+    ''' <summary>
+    ''' A diary's finish: its start plus its duration in minutes; Nothing without a start.
+    ''' </summary>
+    Private Shared Function DiaryFinishDateTime(diary As LKDiaryModel) As Date?
+        Return diary.StartDateTime?.AddMinutes(diary.Duration)
+    End Function
+
+    ''' <summary>
+    ''' A diary of today's session that is this applicant's lesson.
+    ''' </summary>
+    Private Function LessonDiaryPredicate(diary As LKDiaryModel) As Boolean
+        Return diary.TuitionApplicant.HasValue AndAlso diary.TuitionApplicant.Value = Me.TuitionApplicant
+    End Function
+
+    ''' <summary>
+    ''' One of the applicant's diaries that has not finished yet.
+    ''' </summary>
+    Private Function ApplicantActiveDiaryPredicate(diary As LKDiaryModel) As Boolean
+        Dim finish As Date? = DiaryFinishDateTime(diary)
+        Return finish.HasValue AndAlso finish.Value >= Date.Now
+    End Function
+
+    ''' <summary>
+    ''' One of the applicant's diaries that starts on or before the applicant's finish date.
+    ''' </summary>
+    Private Function ApplicantFinishDateDiaryPredicate(diary As LKDiaryModel) As Boolean
+        Return diary.StartDateTime.HasValue AndAlso Me.FinishDate.HasValue AndAlso diary.StartDateTime.Value.Date <= Me.FinishDate.Value.Date
+    End Function
+
     Public Async Function EnsurePupilDiaryIsLoaded() As Task(Of ServerReplyContext)
 
         ' Without a diary collection this returns success but leaves the flag unset, so a later
         ' call retries.
         If Me.IsPupilDiaryLoaded OrElse Me.ParentCollection.DiaryViewModelCollection Is Nothing Then Return New ServerReplyContext
 
-        Dim diaryReply = Await Me.ParentCollection.DiaryViewModelCollection.GetDiaryByTuitionApplicantLookupAsync(Me.TuitionApplicant)
+        Dim diaryReply = Await Me.ParentCollection.DiaryViewModelCollection.GetLookupByTuitionApplicantAsync(Me.TuitionApplicant, ClearList:=False)
         If Not diaryReply.Success Then
             ' On failure the flag stays unset, so the next call tries again.
             BaseViewModel.DisplayErrorMessage("Read Diary", diaryReply.ErrorContext, Nothing)
@@ -149,15 +178,9 @@ Partial Public Class TuitionApplicantViewModel
         Return achieveReply
     End Function
 
-    Public Async Function LoadPhotoConsent(itemType As PupilPoolKeyItemType) As Task(Of ServerReplyContext)
-        ' There is no loaded flag here, so every call fetches the consent again.
-        Dim consentReply = Await Me.GetItemAsync(Me.TuitionApplicant, itemType)
-
-        Return consentReply
-    End Function
 
     ''' <summary>
-    ''' Set once the pupil's diary is loaded (EnsurePupilDiaryIsLoaded, LoadActivityPlanDiaryAsync).
+    ''' Set once the pupil's diary is loaded (EnsurePupilDiaryIsLoaded).
     ''' </summary>
     Public Property IsPupilDiaryLoaded As Boolean
         Get

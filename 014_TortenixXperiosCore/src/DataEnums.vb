@@ -126,6 +126,9 @@ Public Class DataEnums
         DirtyNew = Added
         AwaitingPost = Added
         Undeleted = Unchanged
+        ' The diary lists' spellings of Deleted: entries left in the list but not shown.
+        DeletedInStore = Deleted
+        X210_Deleted = Deleted
     End Enum
     ''' <summary>Determines what records are updated when a major data update is undertaken</summary>
     Public Enum SyncSplitModeEnum

@@ -49,6 +49,17 @@ Public Class CommunicationInfo
         WrapAround = 100106
         PerformingArts = 100107
 
+        ' The V5 view models' spellings: a changed payment schedule, an event delegate's
+        ' invitation, a refund transaction, a user's or a contact's invitation (Ledger, Student:
+        ' the teacher or pupil and any other contact invited to sign in) and a study offer link.
+        CardSchedule = CardScheduleModified
+        EventDelegate = EventInvite
+        Transaction = RefundIssued
+        User = UserInvite
+        Ledger = ContactInvite
+        Student = PupilInvite
+        WebLink = StudyMemberInvite
+
     End Enum
 
     Public Property LinkType As CommunicationLinkTypeEnum = CommunicationLinkTypeEnum.None

@@ -204,9 +204,13 @@ End Enum
 Public Enum DLInvoiceDependantEnum
 	None
 	DLInvoiceLineModel
+	' The spelling some view models use.
+	LINES = DLInvoiceLineModel
 End Enum
 
 Public Enum DLRefundDependantEnum
 	None
 	DLRefundLineModel
+	' The spelling some view models use.
+	DLRefundLines = DLRefundLineModel
 End Enum

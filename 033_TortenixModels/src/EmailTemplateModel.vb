@@ -19,6 +19,10 @@ Public Class EmailTemplateModel
 		''' </summary>
 		EmailTemplateHTML
 		EmailTemplatePlain
+		' The V5 view models' spellings.
+		HTML = EmailTemplateHTML
+		Plain = EmailTemplatePlain
+		PlainText = EmailTemplatePlain
 	End Enum
 
 	''' <summary>
@@ -54,6 +58,17 @@ Public Class EmailTemplateModel
 		EmailTemplateWaitingListForGroup
 		EmailTemplateUserInvite
 		EmailTemplateContactInvite
+		' The V5 view models' spellings: a refund issued, a payment schedule amended or held
+		' (Suspension), a study offer, a user's or a contact's invitation to sign in, a waiting
+		' list invitation and a processed withdrawal.
+		DLRefundSuccess = EmailTemplateRefundSuccess
+		ScheduledPaymentAmended = EmailTemplateScheduledPaymentAmended
+		Suspension = EmailTemplateScheduledPaymentAmended
+		StudyOffer = EmailTemplateStudyOffer
+		UserInvitation = EmailTemplateUserInvite
+		ZendevioInvite = EmailTemplateContactInvite
+		WaitingListInvitation = EmailTemplateWaitingListInvitation
+		Withdrawal = EmailTemplateWithdrawalProcessed
 	End Enum
 
 

@@ -170,9 +170,10 @@ Public Class DefaultImageModel
         ' The exam session and event screens' names for their image types.
         ExamSession = ExamSessionImage
         DefaultEventImage = EventImage
-        ' The activity, audition and group screens' names; the configuration's logos have no
-        ' default images.
+        ' The activity, default image, audition and group screens' names; the configuration's
+        ' logos have no default images.
         Activities = ActivityImage
+        Activity = ActivityImage
         Audition = AuditionImage
         Group_RU = GroupImage
         Logo = None

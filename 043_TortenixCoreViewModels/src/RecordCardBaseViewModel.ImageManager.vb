@@ -45,6 +45,15 @@ Partial Public MustInherit Class RecordCardBaseViewModel(Of T As IRecordCardBase
         Next
     End Sub
 
+    ''' <summary>
+    ''' The name the images are stored under, for a card that names them itself.
+    ''' </summary>
+    Public Sub SetImageName(ImageName As String)
+        For Each Manager In ImageManagerViewModelList.Values
+            Manager.ImageName = ImageName
+        Next
+    End Sub
+
     Public Sub SetImageVisible(Visible As Boolean)
         For Each Manager In ImageManagerViewModelList.Values
             Manager.ShowImage = Visible

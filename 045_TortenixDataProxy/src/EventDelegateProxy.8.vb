@@ -205,4 +205,94 @@ Partial Public Class EventDelegateProxy
         End Using
     End Function
 
+    ''' <summary>
+    ''' Same as the booker lookup, but matched on EventID; the key is passed as a parameter.
+    ''' </summary>
+    Public Async Function EventDelegateLookupByEventIDAsync(ByVal EventID As Guid,
+                                                                  Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of ServerModelListReplyContext(Of LKEventDelegateModel))
+
+        Dim modelretval As New ServerModelListReplyContext(Of LKEventDelegateModel)
+        Dim result = ValidateLocalTable(UseMasterDatabase)
+        If Not result.Success Then
+            modelretval.Success = False
+            modelretval.ErrorContext = result.ErrorContext
+            Return modelretval
+        End If
+
+        Dim TableName As String = "tblEventDelegate"
+        If UseMasterDatabase Then TableName = TableName & "Master"
+        Dim SQL As String = ""
+        Dim sOrderBy As String = GetLookupListSortOrder()
+        If sOrderBy = "" Then sOrderBy = "order by " & TableName & ".EventID"
+
+        SQL = LookupSQL(UseMasterDatabase)
+        SQL &= " where " & TableName & ".EventID = @EventID and " & TableName & ".RecordDeleted=0 " & sOrderBy
+
+        Using command = New SqliteCommand(SQL, LocalDatabase.LocalDatabaseConnection)
+            Try
+                command.Parameters.AddWithValue("@EventID", EventID.ToString)
+                command.CommandType = Data.CommandType.Text
+
+                Using reader As SqliteDataReader = Await command.ExecuteReaderAsync()
+                    'parse the data!
+                    While reader.Read()
+                        modelretval.ModelList.Add(ReadLookup(reader))
+                    End While
+                End Using
+
+                Return modelretval
+            Catch ex As Exception
+                modelretval.Success = False
+                modelretval.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
+                modelretval.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(command)
+                Return modelretval
+            End Try
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' Same as the booker lookup, but matched on PupilID; the key is passed as a parameter.
+    ''' </summary>
+    Public Async Function EventDelegateLookupByPupilIDAsync(ByVal PupilID As Guid,
+                                                                  Optional ByVal UseMasterDatabase As Boolean = False) As Task(Of ServerModelListReplyContext(Of LKEventDelegateModel))
+
+        Dim modelretval As New ServerModelListReplyContext(Of LKEventDelegateModel)
+        Dim result = ValidateLocalTable(UseMasterDatabase)
+        If Not result.Success Then
+            modelretval.Success = False
+            modelretval.ErrorContext = result.ErrorContext
+            Return modelretval
+        End If
+
+        Dim TableName As String = "tblEventDelegate"
+        If UseMasterDatabase Then TableName = TableName & "Master"
+        Dim SQL As String = ""
+        Dim sOrderBy As String = GetLookupListSortOrder()
+        If sOrderBy = "" Then sOrderBy = "order by " & TableName & ".EventID"
+
+        SQL = LookupSQL(UseMasterDatabase)
+        SQL &= " where " & TableName & ".PupilID = @PupilID and " & TableName & ".RecordDeleted=0 " & sOrderBy
+
+        Using command = New SqliteCommand(SQL, LocalDatabase.LocalDatabaseConnection)
+            Try
+                command.Parameters.AddWithValue("@PupilID", PupilID.ToString)
+                command.CommandType = Data.CommandType.Text
+
+                Using reader As SqliteDataReader = Await command.ExecuteReaderAsync()
+                    'parse the data!
+                    While reader.Read()
+                        modelretval.ModelList.Add(ReadLookup(reader))
+                    End While
+                End Using
+
+                Return modelretval
+            Catch ex As Exception
+                modelretval.Success = False
+                modelretval.ErrorContext = ProxyHelper.GetErrorContext(ex, System.Reflection.MethodBase.GetCurrentMethod.ToString)
+                modelretval.ErrorContext.AdditionalInformation = ProxyHelper.DocumentSQLiteCommand(command)
+                Return modelretval
+            End Try
+        End Using
+    End Function
+
 End Class

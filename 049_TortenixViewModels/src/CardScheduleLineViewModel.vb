@@ -800,4 +800,13 @@ Partial Public Class CardScheduleLineViewModel
   End Property
 #End Region
 
+    ''' <summary>
+    ''' Reads the line's model when only its lookup row is held, so that it can be changed; a
+    ''' line already loaded is left as it is.
+    ''' </summary>
+    Public Async Function EnsureItemLoaded() As Task(Of ServerReplyContext)
+        If ItemModelBase IsNot Nothing Then Return New ServerReplyContext
+        Return Await GetItem()
+    End Function
+
 End Class

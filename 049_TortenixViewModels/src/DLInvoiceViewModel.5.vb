@@ -519,10 +519,10 @@ Partial Public Class DLInvoiceViewModel
     ' The base GetItem receives only the mask, so ID must be assigned before that call.
     Me.ID = ID
     Dim context = Await MyBase.GetItem(IncludeDependantsMask)
-    If HaveCardTransaction Then
-      ' Passes False when the base load failed, so the card transactions are refreshed without
-      ' loading data for an item that did not load.
-      CardTransactionViewModelCollection.GetCollection(HaveCardTransaction And Not context.ReturnStatus.Failed, ViewModelMessage.RefreshDataControl)
+    If CardTransactionViewModelCollection IsNot Nothing AndAlso context.Success Then
+      ' Card transactions already shown are read again for the invoice just loaded; an item
+      ' that did not load leaves them as they are.
+      Await CardTransactionViewModelCollection.GetLookupItemsByInvoiceTransID(Me.TransID)
     End If
     Return context
   End Function

@@ -134,7 +134,7 @@ Partial Public Class DLInvoiceViewModel
             Else
                 ' A Payment with status "P" in the filtered ledger marks the amount as
                 ' pending. For example, 125.5 under en-US formats as "*$125.50".
-                If Debtor_SelectLedgerViewModelCollection.vmFilteredList.Where(Function(x) x.TransType = TransType.Payment And x.Status = "P").FirstOrDefault Is Nothing = False Then
+                If Debtor_SelectLedgerViewModelCollection.vmFilteredList.Where(Function(x) x.TransType = TransTypeEnum.Payment And x.Status = "P").FirstOrDefault Is Nothing = False Then
                     Return "*" & String.Format("{0:c}", NettTransValue)
                 Else
                     Return String.Format("{0:c}", NettTransValue)

@@ -370,14 +370,11 @@ Partial Public Class DLRefundViewModel
                 ' A new load starts only when nothing is cached or the cached row is for a
                 ' different debtor. Repeated reads for the same debtor reuse the cache.
                 If m_Debtor_DebtorLK Is Nothing OrElse m_Debtor_DebtorLK.ID <> Debtor Then
-                    Dim ID = Debtor
                     ' The lookup loads on a background task and this getter does not wait for
                     ' it. Until the load finishes it returns the earlier cached row, which may
-                    ' belong to a previous debtor, or Nothing. The ID is copied into a local
-                    ' first so the task fetches the debtor that was current when the load was
-                    ' started.
+                    ' belong to a previous debtor, or Nothing.
                     System.Threading.Tasks.Task.Run(Async Function()
-                                                        Await LKGetDebtorLKAsync(ID)
+                                                        Await EnsureDebtor_DebtorLKLoaded()
                                                     End Function)
                 End If
             End If

@@ -703,12 +703,10 @@ Partial Public Class DLRefundViewModel
                 ' first read after the ID changes returns the previous cached invoice or Nothing,
                 ' and the loaded invoice is seen only on a later read.
                 Task.Run(Async Function()
-                             Dim result = Await DLInvoiceViewModel.GetByID(Me, InvoiceTransID)
+                             Dim result = Await New Tortenix.DataProxy.DLInvoiceProxy().DLInvoiceLookupItemAsync(InvoiceTransID, False)
                              ' If the lookup finds nothing, the existing cache is left untouched.
-                             ' The same happens if Bootstrapper.DL is Nothing when the result
-                             ' arrives.
-                             If Bootstrapper.DL Is Nothing OrElse result Is Nothing Then Return
-                             m_InvoiceTransID_DLInvoiceLK = result
+                             If Not result.Success OrElse result.Model Is Nothing Then Return
+                             m_InvoiceTransID_DLInvoiceLK = New LKDLInvoiceViewModel With {.LKDLInvoiceModel = result.Model}
                          End Function)
             End If
             Return m_InvoiceTransID_DLInvoiceLK

@@ -106,7 +106,7 @@ Partial Public Class DLRefundViewModel
             End If
 
             Me.RaisePropertyChanged(NameOf(DLRefundViewModel.AvailableUserLK))
-            Me.RaisePropertyChanged(NameOf(DLRefundViewModel.User_DisplayName))
+            Me.RaisePropertyChanged("User_DisplayName")
             Me.RaisePropertyChanged(NameOf(DLRefundViewModel.CreatedBy_DisplayName))
             Me.RaisePropertyChanged(NameOf(DLRefundViewModel.AuthorisedBy_DisplayName))
 

@@ -389,9 +389,7 @@ Partial Public Class EventDelegateViewModel
                     ' Runs as a fire-and-forget task so a property read doesn't block the caller.
                     ' Nothing here observes when the task finishes or whether it fails.
                     Task.Run(Async Function()
-                                 Await InvokeMethodAsync(Async Function()
-                                                             m_Debtor_DebtorLK = Await DataHelper.GetLKDebtorViewModelAsync(Me.Debtor)
-                                                         End Function)
+                                 Await EnsureDebtor_DebtorLKLoaded()
                              End Function)
                 End If
             End If

@@ -46,7 +46,7 @@ Partial Public Class EventDelegateViewModel
                 ' is cached now, which is Nothing or the previous contact until a load replaces
                 ' it. Each read while that condition holds starts another task, and every detail
                 ' property below reads through here.
-                If IsNothing(m_Booker_ContactLK) OrElse m_Booker_ContactLK.ID <> Booker Then Task.Run(Function() LK_Load(Booker_ContactLK))
+                If IsNothing(m_Booker_ContactLK) OrElse m_Booker_ContactLK.ID <> Booker Then Task.Run(Function() EnsureBooker_ContactLKLoaded())
             End If
             Return m_Booker_ContactLK
         End Get

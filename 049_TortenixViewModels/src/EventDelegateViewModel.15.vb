@@ -410,7 +410,7 @@ Partial Public Class EventDelegateViewModel
                         ' record for the previous ID after the ID changes. The fetched invoice
                         ' shows up only on a later read. Each read made while the cached ID still
                         ' differs starts another fetch.
-                        m_DepositInvoiceTransID_DLInvoiceLK = EnsembleProxy.GetDLInvoiceLK(Of LKDLInvoiceViewModel)(CType(DepositInvoiceTransID, Guid))
+                        Await EnsureDepositInvoiceTransID_DLInvoiceLKLoaded()
                     End Function
                 )
             Else

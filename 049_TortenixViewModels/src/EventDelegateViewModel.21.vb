@@ -16,9 +16,9 @@ Partial Public Class EventDelegateViewModel
     ''' </summary>
     <DebuggerStepThrough()>
     Public Async Function LoadListLookups(ListLookup As vmEventDelegateListLookupEnum) As Task
-        ' Only ContactTagLK is handled here. Other enum values return without doing anything.
+        ' Only ContactTag is handled here. Other enum values return without doing anything.
         Select Case ListLookup
-            Case vmEventDelegateListLookupEnum.ContactTagLK
+            Case vmEventDelegateListLookupEnum.ContactTag
                 ' The tag list is loaded once per instance. A failed load leaves it Nothing, so a
                 ' later call tries again.
                 If (Me.ContactTagLK Is Nothing) Then

@@ -76,4 +76,38 @@ ExitLoad:
     End Function
 
 #End Region 'Load / Save Methods
+#Region "Available lookups"
+    ' The choices offered on a delegate are its collection's.
+    Public ReadOnly Property AvailableLeaveReasonLK As List(Of LKLeaveReasonViewModel)
+        Get
+            Return ParentCollection?.AvailableLeaveReasonLK
+        End Get
+    End Property
+
+    Public ReadOnly Property AvailableDiscountCodeLK As List(Of LKDiscountCodeViewModel)
+        Get
+            Return ParentCollection?.AvailableDiscountCodeLK
+        End Get
+    End Property
+
+    Public ReadOnly Property AvailableBursaryLK As List(Of LKBursaryViewModel)
+        Get
+            Return ParentCollection?.AvailableBursaryLK
+        End Get
+    End Property
+
+    Public ReadOnly Property AvailableInterestSourceLK As List(Of LKInterestSourceViewModel)
+        Get
+            Return ParentCollection?.AvailableInterestSourceLK
+        End Get
+    End Property
+
+    Public ReadOnly Property AvailableTortenixFormLK As List(Of LKTortenixFormViewModel)
+        Get
+            Return ParentCollection?.AvailableTortenixFormLK
+        End Get
+    End Property
+
+#End Region
+
 End Class

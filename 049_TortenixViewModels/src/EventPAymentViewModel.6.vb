@@ -25,17 +25,10 @@ Partial Public Class EventPaymentViewModel
         ' A load starts only when nothing is cached or the cached item belongs to a different
         ' ID. A matching cache is returned without any lookup.
         If m_EventDelegate_EventDelegateLK Is Nothing OrElse m_EventDelegate_EventDelegateLK.ID <> EventDelegate Then
-          ' The load runs on a pool thread. The changed event and LookupLoaded are therefore
-          ' raised off the calling thread, and handlers that touch the UI have to marshal back
-          ' themselves.
+          ' The load runs on a pool thread, so its change notices are raised off the calling
+          ' thread, and handlers that touch the UI have to marshal back themselves.
           Task.Run(Async Function()
-                     Await LoadNewLookupValue("EventDelegate_EventDelegateLK")
-                     ' The field is assigned before the event is raised. A handler that reads
-                     ' the property then sees the new item instead of the one from before the
-                     ' load.
-                     m_EventDelegate_EventDelegateLK = _cacheViewModels.GetLK(_Database, "LKEventDelegateViewModel", EventDelegate)
-                     RaiseEvent EventDelegate_EventDelegateLKChanged()
-                     LookupLoaded("EventDelegate_EventDelegateLK")
+                     Await EnsureEventDelegate_EventDelegateLKLoaded()
                    End Function)
         End If
       End If

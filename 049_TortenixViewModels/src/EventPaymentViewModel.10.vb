@@ -346,10 +346,10 @@ Partial Public Class EventPaymentViewModel
             If (InvoiceTransID.HasValue) Then
                 If (m_InvoiceTransID_DLInvoiceLK Is Nothing) OrElse (m_InvoiceTransID_DLInvoiceLK.ID <> InvoiceTransID) Then
                     ' The task is not awaited and its result is dropped, so an exception from
-                    ' GetAggregatedItem never reaches the caller of this getter.
+                    ' the load never reaches the caller of this getter.
                     Threading.Tasks.Task.Run(
                         Async Function()
-                            Await LKDLInvoiceViewModel.GetAggregatedItem(m_InvoiceTransID_DLInvoiceLK, InvoiceTransID)
+                            Await EnsureInvoiceTransID_DLInvoiceLKLoaded()
                         End Function
                     )
                 End If

@@ -519,17 +519,10 @@ Partial Public Class EventPaymentViewModel
                 ' different schedule. The check runs on every read, so each read made before the
                 ' background set completes sees the old value and starts its own load.
                 If m_CardSchedule_CardScheduleLK Is Nothing OrElse (m_CardSchedule_CardScheduleLK.ID <> CardSchedule) Then
-                    ' The lookup is built on a thread-pool thread, so the setter and the writes to
-                    ' CardSchedule and Modified run off the calling thread. An exception from
-                    ' CreateLKCardScheduleViewModel stays in the task, which nothing awaits. The
-                    ' cache keeps its old value and the next read tries again.
-                    System.Threading.Tasks.Task.Run(Sub()
-                                                        ' CallByName goes through the property setter rather
-                                                        ' than the field, so the key sync and modified-flag
-                                                        ' rules in the setter also apply to the loaded
-                                                        ' value.
-                                                        CallByName(Me, "CardSchedule_CardScheduleLK", CallType.Set, CreateLKCardScheduleViewModel())
-                                                    End Sub)
+                    ' The lookup is loaded on a thread-pool thread. An exception from the load stays
+                    ' in the task, which nothing awaits. The cache keeps its old value and the next
+                    ' read tries again.
+                    System.Threading.Tasks.Task.Run(Function() EnsureCardSchedule_CardScheduleLKLoaded())
                 End If
             End If
             Return DirectCast(m_CardSchedule_CardScheduleLK, LKCardScheduleViewModel)

@@ -83,7 +83,7 @@ Partial Public Class EventViewModel
                         Else
                             ' Matched on EventID, and only the first match is refreshed. If no
                             ' entry is found, nothing changes.
-                            vmLK = LKEventViewModelCollection.vmLK.Where(Function(x) x.EventID = Me.EventID).FirstOrDefault
+                            vmLK = LKEventViewModelCollection.vmLK.Where(Function(x) x.ID = Me.EventID).FirstOrDefault
                             If vmLK IsNot Nothing Then
                                 ' Swapping the model inside the existing view model keeps the same
                                 ' object in the list, so anything holding that item still sees it.
@@ -103,7 +103,7 @@ Partial Public Class EventViewModel
             ' then throws, the entry is already gone from the list.
             If LKEventViewModelCollection IsNot Nothing Then
                 ' Only the first entry with this EventID is removed.
-                RemovedVMZone = LKEventViewModelCollection.vmLK.Where(Function(x) x.EventID = Me.EventID).FirstOrDefault
+                RemovedVMZone = LKEventViewModelCollection.vmLK.Where(Function(x) x.ID = Me.EventID).FirstOrDefault
                 dbLK = RemovedVMZone.LKEventModel
                 LKEventViewModelCollection.vmLK.Remove(RemovedVMZone)
             End If

@@ -89,6 +89,15 @@ Partial Public Class EventViewModel
 
     End Function
 
+    ''' <summary>
+    ''' The step after a saved event for its appointment date. V5 keeps no appointment for an
+    ''' event apart from the event's own dates, so there is nothing to update and the step
+    ''' succeeds.
+    ''' </summary>
+    Private Function UpdateAppointmentDate() As Task(Of ServerReplyContext)
+        Return Task.FromResult(New ServerReplyContext)
+    End Function
+
     Private Async Function UpdateMediaData() As Task(Of ServerReplyContext)
 
         Dim mServerReply As New ServerReplyContext

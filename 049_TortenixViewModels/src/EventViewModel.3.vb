@@ -255,10 +255,10 @@ Partial Public Class EventViewModel
       If Not UserGetFormattedValue("OverCapacityOption", lFormatted) Then
         ' Comparing a null Nullable(Of Byte) gives Nothing, which If treats as False. A null
         ' option therefore falls through to the empty text, as does any byte that is neither Allow
-        ' nor Add_to_waiting_list.
-        If OverCapacityOption = TortenixEnums.OverCapacityOptionEnum.Allow Then
+        ' nor AddToWaitingList.
+        If OverCapacityOption = EventModel.OverCapacityOptionEnum.Allow Then
           lFormatted = "Allow"
-        ElseIf OverCapacityOption = TortenixEnums.OverCapacityOptionEnum.Add_to_waiting_list Then
+        ElseIf OverCapacityOption = EventModel.OverCapacityOptionEnum.AddToWaitingList Then
           lFormatted = "Add to waiting list"
         Else
           lFormatted = ""
@@ -273,7 +273,7 @@ Partial Public Class EventViewModel
   <VSEditor("tblEvent", "OverCapacityOption")> Public Property OverCapacityOption As System.Nullable(Of Byte)
     Get
       ' The enum member converts implicitly to the Byte that the property stores.
-      If Bootstrapper.isDesignMode Then Return TortenixEnums.OverCapacityOptionEnum.Allow
+      If Bootstrapper.isDesignMode Then Return EventModel.OverCapacityOptionEnum.Allow
       If ItemModel IsNot Nothing Then
         Return ItemModel.OverCapacityOption
       ElseIf LKEventViewModel IsNot Nothing Then

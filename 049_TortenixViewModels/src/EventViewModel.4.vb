@@ -142,7 +142,10 @@ Partial Public Class EventViewModel
         End Get
         Set(value As Boolean)
             Dim oldValue = ItemModel.EvidenceRequired
-            If ChangePropertyValue(ItemModel.EvidenceRequired, value, "EvidenceRequired") Then
+            ' The model keeps the requirement as EventModel.EvidenceRequiredEnum: required means
+            ' with the application.
+            Dim NewValue As Integer = If(value, EventModel.EvidenceRequiredEnum.WithApplication, EventModel.EvidenceRequiredEnum.No)
+            If ChangePropertyValue(ItemModel.EvidenceRequired, NewValue, "EvidenceRequired") Then
                 RaisePropertyChanged("EvidenceRequired")
             End If
             PropertyModified("EvidenceRequired", oldValue, True)

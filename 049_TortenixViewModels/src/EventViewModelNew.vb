@@ -91,7 +91,7 @@ Partial Public Class EventViewModel
         ' The base call fills ToolBarItems and its return value is unused. The append order sets
         ' the order of the tools: base tools, then delegate tools, then finance tools.
         MyBase.DefineMenuToolBar()
-        Dim oDelegateItems As ObservableCollection(Of ToolBarItem) = DirectCast(EventDelegateViewModelCollection, PupilActivityViewModelCollection).DefineMenuToolBar()
+        Dim oDelegateItems As List(Of ToolBarItem) = DirectCast(EventDelegateViewModelCollection, PupilActivityViewModelCollection).DefineMenuToolBar()
         ToolBarItems.Append(oDelegateItems)
         ' ShowToolBarTool is passed as the callback, so the visibility of the finance tools is
         ' still decided by this class.

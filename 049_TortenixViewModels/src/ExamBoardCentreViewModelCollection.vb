@@ -41,7 +41,7 @@ Public Class ExamBoardCentreViewModelCollection
             vmList.Clear()
             For Each Model In ServerReply.ModelList
                 'Add the Item Model
-                Dim vm As New ExamBoardCentreViewModel(Me)
+                Dim vm As New ExamBoardCentreViewModel(Me, True)
                 vm.ItemModelBase = Model
             Next
 
@@ -79,7 +79,7 @@ Public Class ExamBoardCentreViewModelCollection
     ''' <remarks></remarks>
     Public Function Add(ByVal ExamBoardCentreModel As ExamBoardCentreModel) As ExamBoardCentreViewModel
 
-        Dim vm As New ExamBoardCentreViewModel(Me)
+        Dim vm As New ExamBoardCentreViewModel(Me, True)
         ' RefreshModifiedItem finds items by ID, so the centre key is copied into ID here.
         vm.ID = ExamBoardCentreModel.ExamBoardCentre
         vm.ItemModelBase = ExamBoardCentreModel

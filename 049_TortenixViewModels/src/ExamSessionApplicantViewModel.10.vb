@@ -40,7 +40,7 @@ Partial Public Class ExamSessionApplicantViewModel
                 'but no view model
                 If m_Booker_ContactLK Is Nothing OrElse m_Booker_ContactLK.ID <> Booker Then
                     'then look up using the code layer Task method (so that windows asycnc code executes on a background thread)
-                    System.Threading.Tasks.Task.Run(Function() BookerLoadLK())
+                    System.Threading.Tasks.Task.Run(Function() EnsureBooker_ContactLKLoaded())
                 End If
             End If
             ' Until something stores the newly loaded contact in m_Booker_ContactLK, this returns

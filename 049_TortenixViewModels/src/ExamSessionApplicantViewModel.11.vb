@@ -640,15 +640,14 @@ Partial Public Class ExamSessionApplicantViewModel
             ' Every read made in that state starts its own load until one completes, and that
             ' includes reads made by the dependent InvoiceTransID_ fields.
             If InvoiceTransID IsNot Nothing AndAlso (m_InvoiceTransID_DLInvoiceLK Is Nothing OrElse m_InvoiceTransID_DLInvoiceLK.ID <> InvoiceTransID) Then
-                Task.Run(Sub()
-                             ' The lambda reads Me.InvoiceTransID and ViewMode when the task runs,
-                             ' not when it is queued. It therefore loads whatever ID is current at
-                             ' that moment.
-                             m_InvoiceTransID_DLInvoiceLK = LKDLInvoiceViewModel.GetViewModel(ModelFunctions.ModelFunctions_Tortenix.LoadLKDLInvoice(Me.InvoiceTransID), ViewMode)
+                Task.Run(Async Function()
+                             ' The load reads Me.InvoiceTransID when the task runs, not when it is
+                             ' queued. It therefore loads whatever ID is current at that moment.
+                             Await EnsureInvoiceTransID_DLInvoiceLKLoaded()
                              ' This runs on the worker thread and is what tells bound fields that
                              ' the loaded invoice is now available.
                              Modified = True
-                         End Sub)
+                         End Function)
             End If
             ' Returns at once with whatever is cached, without waiting for the task started above.
             InvoiceTransID_DLInvoiceLK = m_InvoiceTransID_DLInvoiceLK

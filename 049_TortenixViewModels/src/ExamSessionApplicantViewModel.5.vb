@@ -835,12 +835,12 @@ Partial Public Class ExamSessionApplicantViewModel
         Get
 
             ' A list from GetAvailableLK takes precedence. Otherwise the full list is filtered to
-            ' entries flagged AvailableLK, and Nothing is returned when no list exists.
+            ' entries not archived, and Nothing is returned when no list exists.
             Dim value = GetAvailableLK(Of LKExamSessionViewModel)()
             If value IsNot Nothing Then Return value.ToList
 
             If ExamSessionLK IsNot Nothing Then
-                Return ExamSessionLK.Where(Function(i) i.AvailableLK).ToList
+                Return ExamSessionLK.Where(Function(i) Not i.Archive).ToList
             End If
 
             Return Nothing

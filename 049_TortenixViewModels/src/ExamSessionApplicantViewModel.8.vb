@@ -485,11 +485,9 @@ Partial Public Class ExamSessionApplicantViewModel
           Task.Run(Async Function()
                      ' The fetched lookup replaces the cache whatever Debtor holds when the load
                      ' finishes, even if Debtor changed again while it was loading.
-                     m_Debtor_DebtorLK = Await LKDebtorViewModel.GetLKDebtorAsync(Debtor)
-                     ' Raised on the thread-pool thread that ran the load, not on the thread that
-                     ' read the property. Only Debtor_DebtorLK is named, so the Debtor_*
-                     ' properties derived from it raise no change notice here.
-                     OnPropertyChanged("Debtor_DebtorLK")
+                     ' The loader raises its change notices on the thread-pool thread that ran
+                     ' the load, not on the thread that read the property.
+                     Await EnsureDebtor_DebtorLKLoaded()
                    End Function)
         End If
       End If

@@ -9,7 +9,7 @@ Partial Public Class ExamSessionApplicantViewModelCollection
 #Region "Public Methods"
 
 #Region "Asynchronous Methods"
-    Public Async Function GetItemsByDebtor(Debtor As Guid) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of PCM.ExamSessionApplicantModel))
+    Public Async Function GetItemsByDebtor(Debtor As Guid) As Task(Of Tortenix.Xperios.Core.ServerModelListReplyContext(Of Tortenix.Xperios.Models.ExamSessionApplicantModel))
 
         With New Tortenix.DataProxy.ExamSessionApplicantProxy()
             Dim lrc = Await .GetExamSessionApplicantByDebtorAsync(Debtor, False)
@@ -108,7 +108,7 @@ Partial Public Class ExamSessionApplicantViewModelCollection
 
             ' After the sync calls, every added, modified or deleted model is sent again as
             ' one list, deleted ones included.
-            Dim updateList = (From x In vmList Where x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.IsAddedOrModifiedOrDeleted Select CType(x.ItemModelBase, PCM.ExamSessionApplicantModel)).ToList
+            Dim updateList = (From x In vmList Where x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.IsAddedOrModifiedOrDeleted Select CType(x.ItemModelBase, Tortenix.Xperios.Models.ExamSessionApplicantModel)).ToList
             If updateList.Count > 0 Then
                 lr = Await .UpdateExamSessionApplicantListAsync(updateList, False)
                 If lr.Success Then

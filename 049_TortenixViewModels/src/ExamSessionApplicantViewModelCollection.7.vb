@@ -17,7 +17,7 @@ Partial Public Class ExamSessionApplicantViewModelCollection
         CurrentLookupEnum = ListLookup
 
         Select Case CurrentLookupEnum
-            Case vmExamSessionApplicantListLookupEnum.ChargePayerLookup
+            Case vmExamSessionApplicantListLookupEnum.ContactTag
                 ' The contact tags are fetched only once and then reused. After a failed load the
                 ' list stays Nothing, so a later call tries again.
                 If Me.ContactTagLK Is Nothing Then

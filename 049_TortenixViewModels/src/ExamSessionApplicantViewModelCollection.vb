@@ -101,10 +101,9 @@ Partial Public Class ExamSessionApplicantViewModelCollection
 
   Public Sub IncrementUpdateStages()
     ' The counter rises by exactly one per call, however many items need an update. For example,
-    ' three flagged items still add 1. The cast throws InvalidCastException if vmList holds any
-    ' other IPupilActivityViewModel type.
+    ' three changed items still add 1.
     If ParentRecordCardViewModel IsNot Nothing _
-      AndAlso (vmList.Where(Function(x) CType(x, ExamSessionApplicantViewModel).NeedsUpdate).Count <> 0) Then
+      AndAlso (vmList.Where(Function(x) x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.IsAddedOrModifiedOrDeleted).Count <> 0) Then
       ParentRecordCardViewModel.UpdateStages = ParentRecordCardViewModel.UpdateStages + 1
     End If
   End Sub
@@ -135,10 +134,10 @@ Partial Public Class ExamSessionApplicantViewModelCollection
       If IsDependancyViewModel Then
         Return ParentViewModel.GetValue(Of List(Of LKExamSessionViewModel))("AvailableExamSessionLK")
       Else
-        ' Outside dependency mode this only keeps entries with ActiveInstitute set. Where throws
+        ' Outside dependency mode this only keeps entries that are not archived. Where throws
         ' if ExamSessionLK was never set. The other Available lookups behave the same way, except
         ' AvailableContactTagLK.
-        Return ExamSessionLK.Where(Function(x) x.ActiveInstitute).ToList
+        Return ExamSessionLK.Where(Function(x) Not x.Archive).ToList
       End If
     End Get
   End Property
@@ -163,7 +162,7 @@ Partial Public Class ExamSessionApplicantViewModelCollection
       If IsDependancyViewModel Then
         Return ParentViewModel.GetValue(Of List(Of LKDiscountCodeViewModel))("AvailableDiscountCodeLK")
       Else
-        Return DiscountCodeLK.Where(Function(x) x.ActiveInstitute).ToList
+        Return DiscountCodeLK.Where(Function(x) Not x.Archive).ToList
       End If
     End Get
   End Property
@@ -188,7 +187,7 @@ Partial Public Class ExamSessionApplicantViewModelCollection
       If IsDependancyViewModel Then
         Return ParentViewModel.GetValue(Of List(Of LKBursaryViewModel))("AvailableBursaryLK")
       Else
-        Return BursaryLK.Where(Function(x) x.ActiveInstitute).ToList
+        Return BursaryLK.Where(Function(x) Not x.Archive).ToList
       End If
     End Get
   End Property
@@ -213,7 +212,7 @@ Partial Public Class ExamSessionApplicantViewModelCollection
       If IsDependancyViewModel Then
         Return ParentViewModel.GetValue(Of List(Of LKVATCodeViewModel))("AvailableVATCodeLK")
       Else
-        Return VATCodeLK.Where(Function(x) x.ActiveInstitute).ToList
+        Return VATCodeLK.Where(Function(x) Not x.Archive).ToList
       End If
     End Get
   End Property
@@ -238,7 +237,7 @@ Partial Public Class ExamSessionApplicantViewModelCollection
       If IsDependancyViewModel Then
         Return ParentViewModel.GetValue(Of List(Of LKInterestSourceViewModel))("AvailableInterestSourceLK")
       Else
-        Return InterestSourceLK.Where(Function(x) x.ActiveInstitute).ToList
+        Return InterestSourceLK.Where(Function(x) Not x.Archive).ToList
       End If
     End Get
   End Property
@@ -263,7 +262,7 @@ Partial Public Class ExamSessionApplicantViewModelCollection
       If IsDependancyViewModel Then
         Return ParentViewModel.GetValue(Of List(Of LKTortenixFormViewModel))("AvailableTortenixFormLK")
       Else
-        Return TortenixFormLK.Where(Function(x) x.ActiveInstitute).ToList
+        Return TortenixFormLK.Where(Function(x) Not x.Archive).ToList
       End If
     End Get
   End Property
@@ -287,7 +286,7 @@ Partial Public Class ExamSessionApplicantViewModelCollection
       If IsDependancyViewModel Then
         Return ParentViewModel.GetValue(Of List(Of LKLeaveReasonViewModel))("AvailableLeaveReasonLK")
       Else
-        Return LeaveReasonLK.Where(Function(x) x.ActiveInstitute).ToList
+        Return LeaveReasonLK.Where(Function(x) Not x.Archive).ToList
       End If
     End Get
   End Property
@@ -312,7 +311,7 @@ Partial Public Class ExamSessionApplicantViewModelCollection
       If IsDependancyViewModel Then
         Return ParentViewModel.GetValue(Of List(Of LKExamBoardCentreViewModel))("AvailableExamBoardCentreLK")
       Else
-        Return ExamBoardCentreLK.Where(Function(x) x.ActiveInstitute).ToList
+        Return ExamBoardCentreLK.Where(Function(x) Not x.Archive).ToList
       End If
     End Get
   End Property
@@ -337,7 +336,7 @@ Partial Public Class ExamSessionApplicantViewModelCollection
       If IsDependancyViewModel Then
         Return ParentViewModel.GetValue(Of List(Of LKExamBoardGradeViewModel))("AvailableExamBoardGradeLK")
       Else
-        Return ExamBoardGradeLK.Where(Function(x) x.ActiveInstitute).ToList
+        Return ExamBoardGradeLK.Where(Function(x) Not x.Archive).ToList
       End If
     End Get
   End Property
@@ -362,7 +361,7 @@ Partial Public Class ExamSessionApplicantViewModelCollection
       If IsDependancyViewModel Then
         Return ParentViewModel.GetValue(Of List(Of LKSubjectViewModel))("AvailableSubjectLK")
       Else
-        Return SubjectLK.Where(Function(x) x.ActiveInstitute).ToList
+        Return SubjectLK.Where(Function(x) Not x.Archive).ToList
       End If
     End Get
   End Property
@@ -388,7 +387,7 @@ Partial Public Class ExamSessionApplicantViewModelCollection
       ' This filters locally even in dependency mode instead of asking the parent for an Available
       ' list. It returns Nothing rather than throwing when there is no source list.
       If ContactTagLK IsNot Nothing Then
-        Return ContactTagLK.Where(Function(x) x.ActiveInstitute).ToList
+        Return ContactTagLK.Where(Function(x) Not x.Archive).ToList
       Else
         Return Nothing
       End If

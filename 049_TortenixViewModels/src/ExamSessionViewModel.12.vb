@@ -16,11 +16,23 @@ Partial Public Class ExamSessionViewModel
 		tabInstructions
 		tabCatalogue
 		tabStatistics
+		' The names the tool bar checks use: the applicants' tab holds their history and their
+		' finance.
+		dlExamSessionApplicant_Historic = tabApplicants
+		dlFinanceManager = tabApplicants
 	End Enum
 
 #End Region
 
 #Region " Public Functions "
+
+	''' <summary>
+	''' The last step of a saved exam session, for its vouchers. V5 keeps no voucher collection on
+	''' an exam session, so there is nothing to save and the step succeeds.
+	''' </summary>
+	Private Function UpdateVoucherCollectionAsync() As Task(Of ServerReplyContext)
+		Return Task.FromResult(New ServerReplyContext)
+	End Function
 
 	''' <summary>
 	''' Each step runs only if the previous reply reported success, so the first failing step's
@@ -92,7 +104,7 @@ Partial Public Class ExamSessionViewModel
 					' the one GetMediaData reads.
 					serverContext = Await storeManagerProxy.DeleteBlobAsync(AzureStoreAccountEnum.TestData, EnsembleViewModel.CurrentCustomer.CustomerNo, "Media/ExamSession", .ID.ToString)
 				Else
-					serverContext = Await storeManagerProxy.SaveByteArrayAsync(AzureStoreAccountEnum.TestData, EnsembleViewModel.CurrentCustomer.CustomerNo, "Media/ExamSession", .ID.ToString, .MediaData, .ContentType)
+					serverContext = Await storeManagerProxy.SaveByteArrayAsync(AzureStoreAccountEnum.TestData, EnsembleViewModel.CurrentCustomer.CustomerNo, "Media/ExamSession", .ID.ToString, .MediaData, .ContentType, BlobCreateOptionEnum.ReplaceIfExists)
 				End If
 			End If
 

@@ -650,6 +650,27 @@ Partial Public Class ExamSessionViewModel
     Public Property ActivitySectionLK As List(Of LKActivitySectionViewModel)
     Public Property ActivityLevelLK As List(Of LKActivityLevelViewModel)
     Public Property LedgerCodeLK As List(Of LKLedgerCodeViewModel)
+
+    ' The choices offered: the entries of each list that are not archived, Nothing while the
+    ' list is not loaded.
+
+    Public ReadOnly Property AvailableServiceTypeLK As List(Of LKServiceTypeViewModel)
+        Get
+            Return ServiceTypeLK?.Where(Function(x) Not x.Archive).ToList
+        End Get
+    End Property
+
+    Public ReadOnly Property AvailableActivitySectionLK As List(Of LKActivitySectionViewModel)
+        Get
+            Return ActivitySectionLK?.Where(Function(x) Not x.Archive).ToList
+        End Get
+    End Property
+
+    Public ReadOnly Property AvailableActivityLevelLK As List(Of LKActivityLevelViewModel)
+        Get
+            Return ActivityLevelLK?.Where(Function(x) Not x.Archive).ToList
+        End Get
+    End Property
 #End Region 'Lookup Lists
 
 End Class

@@ -25,7 +25,7 @@ Partial Public Class FinanceManager
 
                 'PostDebtor_SelectLedgerViewModel
                 PostTransactionViewModel.NegateValues()
-                PostTransactionViewModel.PostDebtor_SelectLedgerViewModel.TransType = Debtor_SelectLedgerViewModel.eTransType.DLAdjustment
+                PostTransactionViewModel.PostDebtor_SelectLedgerViewModel.TransType = TransTypeEnum.DebtorLedgerAdjustment
                 PostTransactionViewModel.PostDebtor_SelectLedgerViewModel.TransLineNo = CInt(CStr(PostTransactionViewModel.DLInvoiceViewModel.Debtor_SelectLedgerViewModelCollection.vmList.Where(Function(x) x.TransID = PostTransactionViewModel.Debtor_SelectLedgerViewModel.TransID).Max(Function(x) x.TransLineNo) + 1))
                 PostTransactionViewModel.PostDebtor_SelectLedgerViewModel.ItemModel.CreatedBy = EnsembleViewModel.CurrentUser.ContactModel.ContactID
                 PostTransactionViewModel.PostDebtor_SelectLedgerViewModel.ItemModel.CreatedByName = EnsembleViewModel.CurrentUser.ContactModel.FirstName & " " & EnsembleViewModel.CurrentUser.ContactModel.FirstName

@@ -15,13 +15,13 @@ Partial Public Class FinanceManager
         Dim Icons As New TortenixIcons
         Dim Items As New ObservableCollection(Of ToolBarItem) From {
             New ToolBarItem With {.ToolBarItemKey = "SepFinance", .ToolBarItemType = ToolBarItem.ToolBarItemTypeEnum.Separator}}
-        For Each Command In {("PostReceipt", "Post Receipt"), ("PostRefund", "Post Refund"), ("PostCredit", "Post Credit"),
+        For Each FinanceCommand As (Key As String, Text As String) In {("PostReceipt", "Post Receipt"), ("PostRefund", "Post Refund"), ("PostCredit", "Post Credit"),
                              ("PostWriteOff", "Post Write Off"), ("PostReturnedReceipt", "Post Returned Receipt"),
                              ("CancelAdjustment", "Cancel Adjustment"), ("ToggleInvoiceStatus", "Change Invoice Status"),
                              ("HoldSchedule", "Hold Payment Schedule"), ("ReleaseSchedule", "Release Payment Schedule")}
-            Dim Key As String = Command.Item1
+            Dim Key As String = FinanceCommand.Key
             Items.Add(New ToolBarItem With {.ToolBarItemKey = Key,
-                                            .ToolBarToolTip = Language.GetLanguageString(Key, Command.Item2),
+                                            .ToolBarToolTip = Language.GetLanguageString(Key, FinanceCommand.Text),
                                             .ButtonPath = Icons.GetIconPath(Key),
                                             .ToolBarItemVisibleAction = Function() ShowToolBarTool(Key)})
         Next
@@ -305,7 +305,7 @@ Partial Public Class FinanceManager
     ''' step shows an error and returns its reply, and later steps are not attempted.
     ''' PupilActivityViewModel must not be Nothing, as every step reads through it.
     ''' </summary>
-    Public Async Function PrepareForFinancialTransaction(ByVal PupilActivityViewModel As IPupilActivityViewModel) As Task(Of ServerReplyContext) Implements IFinanceManager.PrepareForFinancialTransaction
+    Public Async Function PrepareForFinancialTransaction(ByVal PupilActivityViewModel As IPupilActivityViewModel) As Task(Of ServerReplyContext)
         With PupilActivityViewModel
             ' An item that is already loaded is not fetched again. Only the lookups that follow
             ' always run.

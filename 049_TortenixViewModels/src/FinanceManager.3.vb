@@ -7,7 +7,6 @@ Imports Tortenix.Core.ViewModels
 Imports Tortenix.Core
 
 Partial Public Class FinanceManager
-    Inherits ObjectPadViewModel
 
 #Region " Update Functions "
     ''' <summary>

@@ -91,7 +91,7 @@ Partial Public Class FinanceManager
             ' Names and values pair by position, so both lists must keep the same count and order.
             ' {BusinessEmailAddress} takes the reply address, not the from address.
             Dim pairnames As String = "{BusinessName}|{DebtorName}|{ScheduleList}|{NextPayment}|{WebPortalAddress}|{BusinessTelNo}|{BusinessEmailAddress}"
-            Dim pairvalues As String = String.Format("{0}|{1}|{2}|{3}|{4}|{5}|{6}", EnsembleViewModel.CurrentConfiguration.BusinessName, DebtorName, schedulelisthtml, scheduleliststr, WebPortalAddress(LiveOrTest(), EnsembleViewModel.CurrentCustomer.CustomerPrefix), enquirytel, replyemail)
+            Dim pairvalues As String = String.Format("{0}|{1}|{2}|{3}|{4}|{5}|{6}", EnsembleViewModel.CurrentConfiguration.BusinessName, DebtorName, schedulelisthtml, scheduleliststr, WebPortalAddress(Tortenix.DataProxy.ProxyHelper.LiveOrTest(), EnsembleViewModel.CurrentCustomer.CustomerPrefix), enquirytel, replyemail)
 
             Dim cominfo As New CommunicationInfo With {
                 .ContactID = CardScheduleViewModel.Debtor,
@@ -156,7 +156,7 @@ Partial Public Class FinanceManager
         If Not EmailAddress = "" Then
             Dim subject As String = "Change of Payment Schedule for fees at " & EnsembleViewModel.CurrentConfiguration.BusinessName
             Dim pairnames As String = "{BusinessName}|{DebtorName}|{ScheduleList}|{NextPayment}|{WebPortalAddress}|{BusinessTelNo}|{BusinessEmailAddress}"
-            Dim pairvalues As String = String.Format("{0}|{1}|{2}|{3}|{4}|{5}|{6}", EnsembleViewModel.CurrentConfiguration.BusinessName, DebtorName, schedulelisthtml, scheduleliststr, WebPortalAddress(LiveOrTest(), EnsembleViewModel.CurrentCustomer.CustomerPrefix), enquirytel, replyemail)
+            Dim pairvalues As String = String.Format("{0}|{1}|{2}|{3}|{4}|{5}|{6}", EnsembleViewModel.CurrentConfiguration.BusinessName, DebtorName, schedulelisthtml, scheduleliststr, WebPortalAddress(Tortenix.DataProxy.ProxyHelper.LiveOrTest(), EnsembleViewModel.CurrentCustomer.CustomerPrefix), enquirytel, replyemail)
 
             Dim cominfo As New CommunicationInfo With {
                 .ContactID = CardScheduleViewModel.Debtor,

@@ -113,9 +113,9 @@ Partial Public Class FinanceManager
             ' invoice paid value stays unchanged.
             If assTransError.Success Then
                 'Find the unallocated advalue, select the ledger item, movework out the 
-                Dim adv As Debtor_SelectLedgerViewModel = PostTransactionViewModel.DLInvoiceViewModel.Debtor_SelectLedgerViewModelCollection.vmList.Where(Function(x As Debtor_SelectLedgerViewModel) x.TransType = BaseBO.TransTypeEnum.DLAdjustmentCredit AndAlso
-                                                           x.TransID = PostTransactionViewModel.TransID).FirstOrDefault
-                ' Only an adjustment credit with this transaction's ID matches. With no match no
+                Dim adv As Debtor_SelectLedgerViewModel = PostTransactionViewModel.DLInvoiceViewModel.Debtor_SelectLedgerViewModelCollection.vmList.Where(Function(x As Debtor_SelectLedgerViewModel) x.TransType = TransTypeEnum.DebtorLedgerAdjustment AndAlso
+                                                           x.TransID = PostTransactionViewModel.DLInvoiceViewModel.TransID).FirstOrDefault
+                ' Only an adjustment credit of this invoice's transaction matches. With no match no
                 ' ledger row is added, but the invoice paid value is still reduced below.
                 If Not adv Is Nothing Then
                     With adv
@@ -132,7 +132,7 @@ Partial Public Class FinanceManager
                         .CreatedBy = EnsembleViewModel.CurrentUser.ContactModel.ContactID
                         .CreatedByName = EnsembleViewModel.CurrentUser.ContactModel.FirstName & " " & EnsembleViewModel.CurrentUser.ContactModel.FirstName
                         .Narrative1 = InvLineVM.Narrative
-                        .TransType = BaseBO.TransTypeEnum.DLAdjustmentCredit
+                        .TransType = TransTypeEnum.DebtorLedgerAdjustment
                         .TransID = InvLineVM.TransID
                     End With
                     PostTransactionViewModel.DLInvoiceViewModel.Debtor_SelectLedgerViewModelCollection.Add(l)

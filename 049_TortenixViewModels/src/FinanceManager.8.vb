@@ -215,10 +215,10 @@ Partial Public Class FinanceManager
                                                 ' post returns, whether it succeeded or not.
                                                 If Not PostTransactionViewModel.UpdateInProgress Then
                                                   PostTransactionViewModel.UpdateInProgress = True
-                                                  Dim ServerReply = Await PostDLRefundAsync(PostTransactionViewModel, PostTransactionViewModel.TransValue)
+                                                  Dim RefundReply = Await PostDLRefundAsync(PostTransactionViewModel, PostTransactionViewModel.TransValue)
                                                   ' The dialog only closes on success, so a failed
                                                   ' refund stays on screen and can be posted again.
-                                                  If ServerReply.Success Then
+                                                  If RefundReply.Success Then
                                                     PostTransactionViewModel.ParentContainerViewModel.DisplayPanelCollectionViewModel.SelectedPanel = 0
                                                     PostTransactionViewModel.ParentContainerViewModel.DisplayPanelCollectionViewModel.DisplayPanels.Remove(dialogPanel)
                                                   End If

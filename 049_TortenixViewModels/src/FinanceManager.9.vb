@@ -27,7 +27,7 @@ Partial Public Class FinanceManager
         DLRefundViewModelCollection = New DLRefundViewModelCollection(ContainingUpdateableViewModel, ParentContainerViewModel, PostTransactionViewModel.PupilActivityViewModel, True)
       End If
 
-      Dim DLRefundViewModel = New DLRefundViewModel(DLRefundViewModelCollection, True)
+      Dim DLRefundViewModel = New DLRefundViewModel(DLRefundViewModelCollection, True, Nothing, Nothing)
       If DLRefundViewModel.CreateInstance(Of DLRefundModel) Then
         With DLRefundViewModel
           .TransNo = 0
@@ -37,7 +37,7 @@ Partial Public Class FinanceManager
           .TransValue = RefundValue
           .Narrative = PostTransactionViewModel.Narrative
           .InvoiceTransID = PostTransactionViewModel.DLInvoiceViewModel.TransID
-          .CreatedBy = CO.CurrentUser.ContactModel.ContactID
+          .CreatedBy = EnsembleViewModel.CurrentUser.ContactModel.ContactID
           .Status = "P"
         End With
 
@@ -61,8 +61,8 @@ Partial Public Class FinanceManager
             .TransDate = DLRefundViewModel.TransDate
             .TransTypeAbbr = "RFD"
             .TransValue = 0.00  ' this will be some other transaction which updates the Debtor Account balance
-            .CreatedBy = CO.CurrentUser.ContactModel.ContactID
-            .CreatedByName = String.Concat(CO.CurrentUser.ContactModel.FirstName, " ", CO.CurrentUser.ContactModel.FirstName)
+            .CreatedBy = EnsembleViewModel.CurrentUser.ContactModel.ContactID
+            .CreatedByName = String.Concat(EnsembleViewModel.CurrentUser.ContactModel.FirstName, " ", EnsembleViewModel.CurrentUser.ContactModel.FirstName)
             .Narrative1 = DLRefundViewModel.Narrative
             .TransType = 560
             .TransID = DLRefundViewModel.TransID
@@ -168,8 +168,8 @@ Partial Public Class FinanceManager
           ' The ledger row shows the opposite sign of the new receipt, so a receipt of 50 is
           ' listed as -50.
           .TransValue = -DLReceiptViewModel.TransValue
-          .CreatedBy = CO.CurrentUser.ContactModel.ContactID
-          .CreatedByName = String.Concat(CO.CurrentUser.ContactModel.FirstName, " ", CO.CurrentUser.ContactModel.FirstName)
+          .CreatedBy = EnsembleViewModel.CurrentUser.ContactModel.ContactID
+          .CreatedByName = String.Concat(EnsembleViewModel.CurrentUser.ContactModel.FirstName, " ", EnsembleViewModel.CurrentUser.ContactModel.FirstName)
           .Narrative1 = DLReceiptViewModel.Narrative
           .TransType = 520
           .TransID = DLReceiptViewModel.TransID
@@ -249,7 +249,7 @@ Partial Public Class FinanceManager
       '
       ' use the invoice view model to get the database model
       '
-      Dim DLInvoiceLineViewModel = New DLInvoiceLineViewModel(DLAdjustmentViewModelCollection, True)
+      Dim DLInvoiceLineViewModel = New DLInvoiceLineViewModel(DLAdjustmentViewModelCollection, True, Nothing, Nothing)
       Dim ServerReplyContext As ServerReplyContext = Await DLInvoiceLineViewModel.GetItem(TransLineID, 0)
 
       If DLInvoiceLineViewModel.Status = "A" Then ' = "Adjusted" 'Approved 

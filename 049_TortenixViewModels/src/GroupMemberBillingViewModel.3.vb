@@ -865,8 +865,8 @@ Partial Public Class GroupMemberBillingViewModel
                     ' The fetch runs on a worker thread and nothing here waits for it, so this
                     ' read returns the cached debtor as it stands: Nothing, or the item for the
                     ' previous key. Every read made while the key and the cached ID still differ
-                    ' starts another Debtor_DebtorLK_Fetch.
-                    Task.Run(AddressOf Me.Debtor_DebtorLK_Fetch)
+                    ' starts another fetch.
+                    Task.Run(AddressOf Me.EnsureDebtor_DebtorLKLoaded)
                 End If
             End If
             ' Returned whether or not a fetch was started above.

@@ -10,7 +10,7 @@ Partial Public Class GroupMemberBillingViewModel
 					' Starts a load that is not awaited and returns the current value at once.
 					' That value is Nothing or the old package until the load finishes, so callers
 					' must not rely on the first read.
-					Task.Run(Function() LoadPackageLKAsync())
+					Task.Run(Function() EnsurePackage_PackageLKLoaded())
 				End If
 			End If
 			Return m_Package_PackageLK

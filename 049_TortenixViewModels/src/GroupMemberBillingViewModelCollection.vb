@@ -145,7 +145,7 @@ Public Class GroupMemberBillingViewModelCollection
     Public Overloads Property GroupMemberLK As List(Of LKGroupMemberViewModel)
         Get
             If IsDependancyViewModel Then
-                Return ParentViewModel.GetValue(Of List(Of LKGroupMemberViewModel))
+                Return ParentViewModel.GetValue(Of List(Of LKGroupMemberViewModel))("GroupMemberLK")
             Else
                 Return m_GroupMemberLK
             End If
@@ -162,7 +162,7 @@ Public Class GroupMemberBillingViewModelCollection
     Public ReadOnly Property AvailableGroupMemberLK As List(Of LKGroupMemberViewModel)
         Get
             If IsDependancyViewModel Then
-                Return ParentViewModel.GetValue(Of List(Of LKGroupMemberViewModel))
+                Return ParentViewModel.GetValue(Of List(Of LKGroupMemberViewModel))("AvailableGroupMemberLK")
             Else
                 ' GroupMemberLK must be loaded first. If it is still Nothing, Where throws.
                 ' LoadLookups always leaves a list here, possibly empty.
@@ -174,7 +174,7 @@ Public Class GroupMemberBillingViewModelCollection
     Public Overloads Property AcademicYearLK As List(Of LKAcademicYearViewModel)
         Get
             If IsDependancyViewModel Then
-                Return ParentViewModel.GetValue(Of List(Of LKAcademicYearViewModel))
+                Return ParentViewModel.GetValue(Of List(Of LKAcademicYearViewModel))("AcademicYearLK")
             Else
                 Return m_AcademicYearLK
             End If
@@ -187,7 +187,7 @@ Public Class GroupMemberBillingViewModelCollection
     Public ReadOnly Property AvailableAcademicYearLK As List(Of LKAcademicYearViewModel)
         Get
             If IsDependancyViewModel Then
-                Return ParentViewModel.GetValue(Of List(Of LKAcademicYearViewModel))
+                Return ParentViewModel.GetValue(Of List(Of LKAcademicYearViewModel))("AvailableAcademicYearLK")
             Else
                 Return AcademicYearLK.Where(Function(x) Not x.Archive).ToList
 
@@ -198,7 +198,7 @@ Public Class GroupMemberBillingViewModelCollection
     Public Overloads Property BursaryLK As List(Of LKBursaryViewModel)
         Get
             If IsDependancyViewModel Then
-                Return ParentViewModel.GetValue(Of List(Of LKBursaryViewModel))
+                Return ParentViewModel.GetValue(Of List(Of LKBursaryViewModel))("BursaryLK")
             Else
                 Return m_BursaryLK
             End If
@@ -211,7 +211,7 @@ Public Class GroupMemberBillingViewModelCollection
     Public ReadOnly Property AvailableBursaryLK As List(Of LKBursaryViewModel)
         Get
             If IsDependancyViewModel Then
-                Return ParentViewModel.GetValue(Of List(Of LKBursaryViewModel))
+                Return ParentViewModel.GetValue(Of List(Of LKBursaryViewModel))("AvailableBursaryLK")
             Else
                 Return BursaryLK.Where(Function(x) Not x.Archive).ToList
 
@@ -222,7 +222,7 @@ Public Class GroupMemberBillingViewModelCollection
     Public Overloads Property RemissionLK As List(Of LKRemissionViewModel)
         Get
             If IsDependancyViewModel Then
-                Return ParentViewModel.GetValue(Of List(Of LKRemissionViewModel))
+                Return ParentViewModel.GetValue(Of List(Of LKRemissionViewModel))("RemissionLK")
             Else
                 Return m_RemissionLK
             End If
@@ -235,7 +235,7 @@ Public Class GroupMemberBillingViewModelCollection
     Public ReadOnly Property AvailableRemissionLK As List(Of LKRemissionViewModel)
         Get
             If IsDependancyViewModel Then
-                Return ParentViewModel.GetValue(Of List(Of LKRemissionViewModel))
+                Return ParentViewModel.GetValue(Of List(Of LKRemissionViewModel))("AvailableRemissionLK")
             Else
                 Return RemissionLK.Where(Function(x) Not x.Archive).ToList
 

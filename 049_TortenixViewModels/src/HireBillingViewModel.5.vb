@@ -312,7 +312,7 @@ Partial Public Class HireBillingViewModel
                     ' The load is not awaited, so this getter returns whatever is cached now,
                     ' which may be Nothing or an item for an earlier Package ID. Every read while
                     ' the IDs differ starts another run.
-                    Task.Run(Function() LoadPackageLookupAsync())
+                    Task.Run(Function() EnsurePackage_PackageLKLoaded())
                 End If
             End If
             Return m_Package_PackageLK

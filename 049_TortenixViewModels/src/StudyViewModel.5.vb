@@ -199,7 +199,7 @@ Partial Public Class StudyViewModel
 
         ' CType needs the member collection to be a PupilActivityViewModelCollection or derived
         ' from it. Any other type throws at run time while the toolbar is being built.
-        Dim StudyMembers As ObservableCollection(Of ToolBarItem) = CType(StudyMemberViewModelCollection, PupilActivityViewModelCollection).DefineMenuToolBar()
+        Dim StudyMembers As List(Of ToolBarItem) = CType(StudyMemberViewModelCollection, PupilActivityViewModelCollection).DefineMenuToolBar()
         ToolBarItems.Append(StudyMembers)
         ' Passing ShowToolBarTool makes the finance buttons use the same visibility rule as the
         ' study's own buttons.
