@@ -3,7 +3,7 @@ Imports Tortenix.Xperios.Core
 Partial Public Class ActivityPlanViewModel
 #Region "Load Pupil Lookup"
 
-	Public Async Function LoadPupilListLookupAsync(ActivityPlanYearViewModel As ActivityPlanYearViewModel) As Task(Of ServerReplyContext)
+	Public Overloads Async Function LoadPupilListLookupAsync(ActivityPlanYearViewModel As ActivityPlanYearViewModel) As Task(Of ServerReplyContext)
 		' The load runs once. The flag is set only after success, so a failed load is retried.
 		If ActivityPlanYearViewModel.PupilActivitiesLoaded = False Then
 

@@ -261,7 +261,7 @@ Partial Public Class ActivityRateViewModel
     End Sub
 
 
-    Public Overrides ReadOnly Property IconColour As TortenixCoreEnums.StandardColoursEnum
+    Public ReadOnly Property IconColour As TortenixCoreEnums.StandardColoursEnum
         Get
             ' The icon colour follows the rate type: "D" and "G" each get their own colour, and
             ' every other type shares one.

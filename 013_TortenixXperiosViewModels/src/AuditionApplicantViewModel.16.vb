@@ -468,7 +468,11 @@ Partial Public Class AuditionApplicantViewModel
         End Get
     End Property
 
-    Public Overrides WriteOnly Property StartDate() As Date?
+    Public Overrides Property StartDate() As Date?
+        Get
+            ' An audition applicant keeps no start date.
+            Return Nothing
+        End Get
         Set(value As Date?)
 
         End Set

@@ -708,12 +708,12 @@ Partial Public Class AuditionViewModel
     ''' type gets Nothing. With no ServiceTypeLK loaded the result is Nothing rather than an empty
     ''' list.
     ''' </summary>
-    Public Overrides Function GetAvailableLK(Of ListType)() As IEnumerable(Of ListType)
+    Public Overrides Function GetAvailableLK(Of ListType As ILKBaseViewModel)() As IEnumerable(Of ListType)
         'So Service type does not try and get codes in View Mode
         If GetType(ListType) Is GetType(LKServiceTypeViewModel) Then
 
             If ServiceTypeLK Is Nothing Then Return Nothing
-            Return (From x In ServiceTypeLK Where x.IsAudition).ToList
+            Return (From x In ServiceTypeLK Where ServiceTypeModel.IsAuditionServiceType(CType(x.ServiceTypeCategory, ServiceTypeModel.ServiceTypeCategoryEnum))).ToList
         End If
         Return Nothing
     End Function

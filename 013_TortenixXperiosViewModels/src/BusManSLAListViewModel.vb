@@ -268,7 +268,7 @@ Public Class BusManSLAListViewModel
     ''' </summary>
     ''' <param name="CommunicationMode"></param>
     ''' <returns></returns>
-    Public Overrides Async Function SendMessageAsync(CommunicationMode As CommunicationsViewModel.CommunicationModeEnum) As Task
+    Public Async Function SendMessageAsync(CommunicationMode As CommunicationsViewModel.CommunicationModeEnum) As Task
         ' Assumes a current SLA row; ShowCommunicationTools only enables SendMail when one
         ' exists.
         Dim vm As New CommunicationsViewModel(Me, Me, CommunicationMode) With {

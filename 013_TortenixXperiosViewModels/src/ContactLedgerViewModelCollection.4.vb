@@ -7,6 +7,61 @@ Imports Tortenix.Xperios.Models.Constants
 Partial Public Class ContactLedgerViewModelCollection
     Inherits ListBaseViewModelCollection(Of IContactLedgerViewModel)
 
+#Region "Process Command"
+
+    ''' <summary>
+    ''' Runs the ledger toolbar commands of DefineMenuToolBar; any other command goes to the base.
+    ''' </summary>
+    Public Overrides Async Function ProcessCommandAsync(Param As Object) As Task(Of CommandReplyContext)
+
+        Select Case CStr(Param)
+
+            Case "ReAllocate"
+                Return PrepareReAllocate().ToCommandReplyContext(True)
+
+            Case "PostRefund"
+                Return PreparePostDLRefund().ToCommandReplyContext(True)
+
+            Case "ExportStatement"
+                Return ExportStatement().ToCommandReplyContext(True)
+
+            Case "ShowCalculation"
+                ShowCalculateDsc(CType(CurrentListViewModel, DLInvoiceViewModel), CType(CurrentRelatedTransaction, DLInvoiceLineViewModel))
+                Return New CommandReplyContext(True)
+
+            Case "ViewInvoice"
+                Return (Await ViewInvoiceAsync(CType(CurrentListViewModel, DLInvoiceViewModel))).ToCommandReplyContext(True)
+
+            Case "ViewCredit"
+                Return (Await ViewCreditAsync(CType(CurrentListViewModel, DLInvoiceViewModel))).ToCommandReplyContext(True)
+
+            Case "EmailInvoiceLink"
+                Return (Await SendPrintInvoiceEmailAsync(CType(CurrentListViewModel, DLInvoiceViewModel))).ToCommandReplyContext(True)
+
+            Case "EmailCreditLink"
+                Return (Await SendPrintCreditEmailAsync(CType(CurrentListViewModel, DLInvoiceViewModel))).ToCommandReplyContext(True)
+
+            Case "DeleteTransaction"
+                Return (Await DeleteAdjustmentAsync()).ToCommandReplyContext(True)
+
+            Case "ResetItem"
+                Return (Await ResetItemAsync()).ToCommandReplyContext(True)
+
+            Case "ResetLedger"
+                Return (Await ResetLedgerAsync()).ToCommandReplyContext(True)
+
+            Case "BestAllocate"
+                Return (Await BestAllocateAsync()).ToCommandReplyContext(True)
+
+            Case Else
+                Return Await MyBase.ProcessCommandAsync(Param)
+
+        End Select
+
+    End Function
+
+#End Region
+
 #Region "Reallocation"
     ''' <summary>
     ''' True only when the root is a ContactViewModel and the open section's inner tab is its
@@ -21,12 +76,6 @@ Partial Public Class ContactLedgerViewModelCollection
             Select Case _rootvm.SelectedTabIndex
                 Case TabsEnum.TabPosts
                     If _rootvm.DebtorViewModel.SelectedTabIndex = DebtorViewModel.TabIndexEnum.TabInvoices Then Return True
-                Case TabsEnum.TeacherTab
-                    If _rootvm.TeacherViewModel.SelectedTabIndex = TeacherTabsEnum.Invoices Then Return True
-                Case TabsEnum.SchoolTab
-                    If _rootvm.SchoolViewModel.SelectedTabIndex = SectionTabsEnum.Invoices Then Return True
-                Case TabsEnum.SocietyTab
-                    If _rootvm.CentreViewModel.SelectedTabIndex = SectionTabsEnum.Invoices Then Return True
             End Select
         End If
 
@@ -74,7 +123,7 @@ Partial Public Class ContactLedgerViewModelCollection
         End If
 
         'Set up initial object
-        Dim _tempvm As New PostTransactionViewModel(RootViewModel, Me, _selctvm.TransType) With _
+        Dim _tempvm As New PostTransactionViewModel(RootViewModel, Me, _selctvm.TransType, Nothing) With _
                     {.DebtorName = _debtorname _
                     , .DialogName = "Re-allocate Posting" _
                     , .DLInvoiceViewModel = _tcvm _

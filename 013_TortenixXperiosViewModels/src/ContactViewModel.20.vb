@@ -17,7 +17,7 @@ Partial Public Class ContactViewModel
     ''' ContactAssociationViewModelCollection. The filled recipient list is then handed to the
     ''' view loader.
     ''' </summary>
-    Public Overrides Async Function SendMessageAsync(CommunicationMode As CommunicationsViewModel.CommunicationModeEnum) As Task
+    Public Async Function SendMessageAsync(CommunicationMode As CommunicationsViewModel.CommunicationModeEnum) As Task
 
         'Load lookups to ensure that associations are loaded and we can resolve the communication info...
         Await LoadContactAssociationLookupsAsync()

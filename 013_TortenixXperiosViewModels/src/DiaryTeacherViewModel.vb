@@ -115,7 +115,7 @@ Public Class DiaryTeacherViewModel
     Public ReadOnly Property TravelDistance_Visible As Boolean
         Get
             ' Hidden when the configuration sets teacher travel calculation to None.
-            Return XperiosViewModel.CurrentConfiguration.CalculateTeacherTravel <> TeacherCalculateTravel.None
+            Return XperiosViewModel.CurrentConfiguration.CalculateTeacherTravel <> ConfigurationModel.CalculateTeacherTravelEnum.None
         End Get
     End Property
 
@@ -241,8 +241,7 @@ Public Class DiaryTeacherViewModel
     '''  </summary>
     Public ReadOnly Property TeacherContract_Visible As Boolean
         Get
-            ' Needs both contract payment and at least one contract applying at these
-            ' premises.
+            ' Needs both contract payment and at least one contract of the teacher.
             Return PaymentType = "C" AndAlso FilteredTeacherContractLK.Count > 0
         End Get
     End Property
@@ -318,14 +317,6 @@ Public Class DiaryTeacherViewModel
             If EditDiaryInfoViewModel.SelectedActivity Is Nothing OrElse EditDiaryInfoViewModel.LKTaskResultViewModel Is Nothing Then Return Nothing
             ' Only results whose MarkAsDelivered matches the entry's result are offered.
             Dim x As IEnumerable(Of LKTaskResultViewModel) = EditDiaryInfoViewModel.TaskResultLK.Where(Function(y) y.MarkAsDelivered = EditDiaryInfoViewModel.LKTaskResultViewModel.MarkAsDelivered)
-            ' MadeUp is checked before MakeUp. An activity with both flags is filtered on
-            ' MadeUp only. For example, an entry result with MarkAsDelivered False on a MadeUp
-            ' activity offers only results with MarkAsDelivered False and MadeUp True.
-            If EditDiaryInfoViewModel.SelectedActivity.MadeUp Then
-                x = x.Where(Function(y) y.MadeUp)
-            ElseIf EditDiaryInfoViewModel.SelectedActivity.MakeUp Then
-                x = x.Where(Function(y) y.MakeUp)
-            End If
             If EditDiaryInfoViewModel.LKTaskResultViewModel.MarkAsDelivered = False Then
                 x = x.Where(Function(y) Not y.MarkAsDelivered)
             End If
@@ -366,7 +357,7 @@ Public Class DiaryTeacherViewModel
     Public ReadOnly Property TaskResult_Visible As Boolean
         Get
             ' Shown only when the entry has a task result and more than one teacher.
-            Return EditDiaryInfoViewModel.TaskResult IsNot Nothing AndAlso EditDiaryInfoViewModel.DiaryTeacherList.Count > 1
+            Return EditDiaryInfoViewModel.LKTaskResultViewModel IsNot Nothing AndAlso EditDiaryInfoViewModel.DiaryTeacherList.Count > 1
         End Get
     End Property
 
@@ -393,8 +384,8 @@ Public Class DiaryTeacherViewModel
                 RaisePropertyChanged("LKTeacherViewModel")
                 ' Bindings re-read the contract list whenever the teacher changes.
                 RaisePropertyChanged("FilteredTeacherContractLK")
-                ' Prefers the primary contract, falling back to the first one that applies at
-                ' these premises. Nothing when the list is empty.
+                ' Prefers the primary contract, falling back to the teacher's first one.
+                ' Nothing when the list is empty.
                 LKTeacherContractViewModel = (If(FilteredTeacherContractLK.Where(Function(x) x.PrimaryContract = True).FirstOrDefault, FilteredTeacherContractLK.FirstOrDefault))
                 ' Having no contract forces ad hoc payment. Having one switches to contract
                 ' payment through the IsContract setter.
@@ -410,12 +401,12 @@ Public Class DiaryTeacherViewModel
     End Property
 
     ''' <summary>
-    ''' A contract with no premises number applies at any premises. A new list is built on every
-    ''' read, so Count and Any re-run the filter.
+    ''' The contracts of this row's teacher; none while no teacher is chosen. A new list is built
+    ''' on every read, so Count and Any re-run the filter.
     ''' </summary>
     Public ReadOnly Property FilteredTeacherContractLK As List(Of LKTeacherContractViewModel)
         Get
-            Return EditDiaryInfoViewModel.TeacherContractLK.Where(Function(x) x.PremisesNumber Is Nothing OrElse x.PremisesNumber = EditDiaryInfoViewModel.PremisesNumber).ToList()
+            Return EditDiaryInfoViewModel.TeacherContractLK.Where(Function(x) m_LKTeacherViewModel IsNot Nothing AndAlso x.TeacherID = m_LKTeacherViewModel.ID).ToList()
         End Get
     End Property
 
@@ -469,17 +460,16 @@ Public Class DiaryTeacherViewModel
         ' The backing fields are written directly so that loading does not set Modified on the
         ' entry. It also keeps the LKTeacherViewModel setter from replacing the stored
         ' contract and payment type.
-        m_LKTeacherViewModel = (From x In TeacherLK Where x.TeacherID = TeacherDiaryViewModel.EmployeeID).FirstOrDefault
+        m_LKTeacherViewModel = (From x In TeacherLK Where x.ID = TeacherDiaryViewModel.TeacherID).FirstOrDefault
         ' Each lookup uses FirstOrDefault, so an ID with no match in its list leaves the
         ' selection as Nothing.
-        m_LKTeacherContractViewModel = (From x In FilteredTeacherContractLK Where x.TeacherContractID = TeacherDiaryViewModel.TeacherContractID).FirstOrDefault
-        m_LKTaskResultViewModel = (From x In EditDiaryInfoViewModel.TaskResultLK Where x.TaskResultID = TeacherDiaryViewModel.TaskResultID).FirstOrDefault
+        m_LKTeacherContractViewModel = (From x In FilteredTeacherContractLK Where x.ID = TeacherDiaryViewModel.TeacherContract).FirstOrDefault
+        m_LKTaskResultViewModel = (From x In EditDiaryInfoViewModel.TaskResultLK Where x.ID = TeacherDiaryViewModel.TaskResult).FirstOrDefault
         PaymentType = TeacherDiaryViewModel.PaymentType
         AdhocPayment = TeacherDiaryViewModel.AdhocPayment
         TravelAllowance = TeacherDiaryViewModel.TravelAllowance
         BreakAllowance = TeacherDiaryViewModel.BreakAllowance
-        ' True when at least one contract applies at this entry's premises, whatever the
-        ' stored payment type.
+        ' True when the teacher has at least one contract, whatever the stored payment type.
         ContractedTeacher = FilteredTeacherContractLK.Any
         DiaryID = TeacherDiaryViewModel.DiaryID
     End Sub
@@ -490,7 +480,7 @@ Public Class DiaryTeacherViewModel
         ' A new teacher defaults to the first available teacher, or Nothing if none are
         ' available.
         m_LKTeacherViewModel = AvailableTeacherLK.FirstOrDefault
-        m_LKTeacherContractViewModel = (From x In FilteredTeacherContractLK Where x.TeacherContractID = Nothing).FirstOrDefault
+        m_LKTeacherContractViewModel = (From x In FilteredTeacherContractLK Where x.ID = Nothing).FirstOrDefault
         ' "C" only when a matching contract was found, otherwise ad hoc ("A").
         PaymentType = If(m_LKTeacherContractViewModel Is Nothing, "A", "C")
         AdhocPayment = 0.0
@@ -506,8 +496,8 @@ Public Class DiaryTeacherViewModel
         Me.EditDiaryInfoViewModel = EditDiaryInfoViewModel
 
         ' Nothing when TeacherID is not in the available list.
-        m_LKTeacherViewModel = AvailableTeacherLK.Where(Function(x) x.TeacherID = TeacherID).FirstOrDefault
-        m_LKTeacherContractViewModel = (From x In FilteredTeacherContractLK Where x.TeacherContractID = Nothing).FirstOrDefault
+        m_LKTeacherViewModel = AvailableTeacherLK.Where(Function(x) x.ID = TeacherID).FirstOrDefault
+        m_LKTeacherContractViewModel = (From x In FilteredTeacherContractLK Where x.ID = Nothing).FirstOrDefault
         ' Uses "N" instead of "A" when no contract matched. AdhocPayment_Visible,
         ' TeacherContract_Visible and IsContract are all False for "N". ContractedTeacher and
         ' the task result keep their defaults here.

@@ -11,7 +11,7 @@ Partial Public Class DiaryViewModelCollection
 	Public Async Function GetDiaryByPupilActivityIDLookupAsync(ByVal PupilActivityID As Guid, ByVal ActivityPlanYear As Guid?) As Task(Of ServerReplyContext)
 		' Any entry already held for this pupil counts as loaded. The method then returns an
 		' empty reply without asking the server.
-		If Me.VmList.Any(Function(x) x.LKDiaryModel.PupilActivityID = PupilActivityID) Then
+		If Me.VmList.Any(Function(x) x.Owner = PupilActivityID) Then
 			Return New ServerReplyContext
 		End If
 
@@ -62,9 +62,9 @@ Partial Public Class DiaryViewModelCollection
 			Dim returnObj = Await SessionBasedObjectSvr.DiaryLookupByActivityPlanYearAsync(ActivityPlanYear)
 			If returnObj.Success Then
 				For Each Model In returnObj.ModelList
-					' Entries whose Id is already in the list are skipped, so repeated calls
+					' Entries whose DiaryID is already in the list are skipped, so repeated calls
 					' for a plan year add no duplicates.
-					Dim ThisDiary = (From m In Me.VmList Where m.LKDiaryModel.Id = Model.Id).FirstOrDefault
+					Dim ThisDiary = (From m In Me.VmList Where m.DiaryID = Model.DiaryID).FirstOrDefault
 					If ThisDiary Is Nothing Then
 						Dim NewViewModel = New DiaryViewModel(Me, True, Nothing, New LKDiaryViewModel With {.LKDiaryModel = Model}, False)
 					End If

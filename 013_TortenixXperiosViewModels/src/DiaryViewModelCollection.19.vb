@@ -19,7 +19,7 @@ Partial Public Class DiaryViewModelCollection
                                CurrentListViewModel.MakeUp = True,
                                "Edit Makeup Diary Entry",
                                "Edit Scheduled Diary Entry"),
-                            .IconPath = RootViewModel.ToolBarItems.Where(Function(x As ToolBarItem) x.ButtonFunction = ToolBarButtonFunctions.DiaryEnabled).FirstOrDefault.ButtonPath,
+                            .IconPath = RootViewModel.ToolBarItems.Where(Function(x As ToolBarItem) x.ToolBarItemKey = "EditDiaryEntry").FirstOrDefault.ButtonPath,
                             .SelectedActivity = CurrentListViewModel,
                             .TeacherLK = TeacherLK,
                             .TeacherContractLK = TeacherContractLK,
@@ -46,6 +46,13 @@ Partial Public Class DiaryViewModelCollection
         DisplayContainerViewModel.FlyinPanelShow = True
         EditDiaryInfoViewModel.ToolbarCoordinator.RefreshToolbarInline()
     End Function
+
+    ''' <summary>
+    ''' Closes the edit fly-in; the diary entry keeps the values it had before the edit.
+    ''' </summary>
+    Private Sub CloseAddDiaryEntry()
+        DisplayContainerViewModel.FlyinPanelShow = False
+    End Sub
 
 
 #End Region
@@ -122,7 +129,7 @@ Partial Public Class DiaryViewModelCollection
                 ' Entries whose ID is already listed are skipped only when appending, so
                 ' loading the same year twice adds no duplicates.
                 If Not ClearList Then
-                    If VmList.Any(Function(f) f.Model.ID = LKDiaryModel.ID) Then Continue For
+                    If VmList.Any(Function(f) f.DiaryID = LKDiaryModel.DiaryID) Then Continue For
                 End If
                 Dim AddItem As New DiaryViewModel(
                 Me,

@@ -60,7 +60,7 @@ Partial Public Class DiaryViewModelCollection
                 ' narrow this list for plans linked to terms.
                 Return From x In VmList
                    Where x.ActivityPlanYear = SelectedActivityPlanYearViewModel.ActivityPlanYear _
-                          AndAlso x.ContactCategory = ScheduleContactCategoryEnum.CONTACT_TEACHER _
+                          AndAlso x.ContactCategory = XperiosEnums.ContactCategoryEnum.Teacher _
                           AndAlso x.AcademicYearTerm = SelectedActivityPlanYearViewModel.SelectedDiaryTermSummaryViewModel.AcademicYearTerm
                    Order By x.SessionNo, x.MakeUp
             Else
@@ -68,7 +68,7 @@ Partial Public Class DiaryViewModelCollection
                 ' taken from the filtered list.
                 Return From x In VmFilteredList
                       Where x.ActivityPlanYear = SelectedActivityPlanYearViewModel.ActivityPlanYear _
-                             AndAlso x.ContactCategory = ScheduleContactCategoryEnum.CONTACT_TEACHER
+                             AndAlso x.ContactCategory = XperiosEnums.ContactCategoryEnum.Teacher
                       Order By x.SessionNo, x.MakeUp
             End If
 
@@ -139,14 +139,9 @@ Partial Public Class DiaryViewModelCollection
             End If
 
             ' This runs on every set, even when the value is unchanged, so the current session
-            ' is always reset to the first one in the list. VLE service plans take the first
-            ' teacher session, and all others take the first venue session. If the list is
+            ' is always reset to the first venue session in the list. If the list is
             ' Nothing or empty, the current session becomes Nothing.
-            If SelectedActivityPlanYearViewModel Is Nothing OrElse SelectedActivityPlanYearViewModel.ActivityPlanViewModel.ServiceType_ServiceTypeCategory <> LA_ServiceTypeCategoryEnum.VLE Then
-                Me.CurrentVenueListViewModel = ActivityPlanYearVenueDiaryList?.FirstOrDefault
-            Else
-                Me.CurrentVenueListViewModel = ActivityPlanYearTeacherDiaryList?.FirstOrDefault
-            End If
+            Me.CurrentVenueListViewModel = ActivityPlanYearVenueDiaryList?.FirstOrDefault
 
         End Set
     End Property
@@ -235,14 +230,6 @@ Partial Public Class DiaryViewModelCollection
         End Get
     End Property
 
-    Public ReadOnly Property ShowTuitionInfoInGrid As Boolean
-        Get
-            ' Tuition columns are shown for every schedule owner type except the two VLE group
-            ' types.
-            Return If (ActivityPlanViewModelCollection.ScheduleOwnerType <> ScheduleOwnerTypeEnum.VLENamedGroup AndAlso ActivityPlanViewModelCollection.ScheduleOwnerType <> ScheduleOwnerTypeEnum.VLEUserGroup, True, False)
-        End Get
-    End Property
-
     Public ReadOnly Property Teacher_ColLabel As String
         Get
             Return _Teacher_ColLabel
@@ -259,29 +246,6 @@ Partial Public Class DiaryViewModelCollection
             Return _ContactTimeEquiv_ColLabel
         End Get
     End Property
-
-    Private Function CreateDiaryViewModel(LKDiaryModel As LKDiaryModel, owningCalendar As String) As DiaryViewModel
-        Dim _viewModel As New LKDiaryViewModel()
-        _viewModel.LKDiaryModel = LKDiaryModel
-        Dim _dvm As New DiaryViewModel(Me, False, Nothing, _viewModel, False) With {.OwningCalendarId = owningCalendar}
-
-        ' For VLE group owners, lead and pupil entries belong to the group itself. All other
-        ' entries belong to their own owner.
-        If ActivityPlanViewModelCollection.ScheduleOwnerType = ScheduleOwnerTypeEnum.VLEUserGroup OrElse
-                ActivityPlanViewModelCollection.ScheduleOwnerType = ScheduleOwnerTypeEnum.VLENamedGroup Then
-            If LKDiaryModel.ContactCategory = DataEnums.ScheduleContactCategoryEnum.LEAD OrElse
-                    LKDiaryModel.ContactCategory = DataEnums.ScheduleContactCategoryEnum.CONTACT_PUPIL Then
-                ' Guid.ToString gives lowercase hex, so both branches upper-case the value to
-                ' keep resource IDs in one form.
-                _dvm.OwningResourceId = ActivityPlanViewModelCollection.ScheduleOwnerID.ToString.ToUpper()
-            Else
-                _dvm.OwningResourceId = LKDiaryModel.Owner.ToString.ToUpper()
-            End If
-        Else
-            _dvm.OwningResourceId = LKDiaryModel.Owner.ToString.ToUpper()
-        End If
-        Return _dvm
-    End Function
 
     ''' <summary>
     ''' With ClearList True, the existing list is replaced. With ClearList False, the new term's

@@ -43,10 +43,8 @@ Public Class Diary_FindMessageRecipientsForPupilsViewModel
             Return False
         End If
         If Me.ItemModel Is Nothing = False Then
-            ' A missing model and a model whose Adult has no value both yield Nothing.
-            If Me.ItemModel.Adult.HasValue = True Then
-                Return Me.ItemModel.Adult
-            End If
+            ' A missing model yields Nothing.
+            Return Me.ItemModel.Adult
         End If
         Return Nothing
     End Get
@@ -60,7 +58,7 @@ Public Class Diary_FindMessageRecipientsForPupilsViewModel
         ' TempOriginalValue is read on the line above, before ChangePropertyValue runs, so
         ' PropertyModified receives the value from before the edit. Moving that read below this
         ' call would hand over the new value instead.
-        If Me.ChangePropertyValue(Me.ItemModel.Adult, Value, "Adult") Then
+        If Me.ChangePropertyValue(Me.ItemModel.Adult, Value.GetValueOrDefault(), "Adult") Then
             ' The _Visible notification goes out with the value because ShowNonBlank rules on
             ' other fields read the value. Keep the pair together when adding fields.
             Me.RaisePropertyChanged("Adult")
@@ -664,9 +662,7 @@ Public Class Diary_FindMessageRecipientsForPupilsViewModel
             Return False
         End If
         If Me.ItemModel Is Nothing = False Then
-            If Me.ItemModel.Contact2IncludeInCorrespondence.HasValue = True Then
-                Return Me.ItemModel.Contact2IncludeInCorrespondence
-            End If
+            Return Me.ItemModel.Contact2IncludeInCorrespondence
         End If
         Return Nothing
     End Get
@@ -677,7 +673,7 @@ Public Class Diary_FindMessageRecipientsForPupilsViewModel
         Dim TempOriginalValue As [Boolean]? = Me.ItemModel.Contact2IncludeInCorrespondence
         ' The prior value, which may be Nothing, is captured above so the change log records the
         ' state before this edit.
-        If Me.ChangePropertyValue(Me.ItemModel.Contact2IncludeInCorrespondence, Value, "Contact2IncludeInCorrespondence") Then
+        If Me.ChangePropertyValue(Me.ItemModel.Contact2IncludeInCorrespondence, Value.GetValueOrDefault(), "Contact2IncludeInCorrespondence") Then
             Me.RaisePropertyChanged("Contact2IncludeInCorrespondence")
             Me.RaisePropertyChanged("Contact2IncludeInCorrespondence_Visible")
         End If
@@ -1254,7 +1250,7 @@ Public Class Diary_FindMessageRecipientsForPupilsViewModel
             Return System.Guid.Parse("00000000-0000-0000-0000-000000000000")
         End If
         If Me.ItemModel Is Nothing = False Then
-            Return Me.ItemModel.TuitionApplicant
+            Return Me.ItemModel.Owner
         End If
         ' TuitionApplicant is a plain Guid rather than a nullable one, so Nothing here converts to
         ' the default Guid. Without a model the getter gives that default, never a null.
@@ -1264,10 +1260,10 @@ Public Class Diary_FindMessageRecipientsForPupilsViewModel
         If Me.ItemModel Is Nothing Then
             Return
         End If
-        Dim TempOriginalValue As Guid = Me.ItemModel.TuitionApplicant
+        Dim TempOriginalValue As Guid = Me.ItemModel.Owner
         ' Unlike the other fields, no _Visible notification follows. TuitionApplicant_Visible
         ' never reads the value, so a change cannot alter it.
-        If Me.ChangePropertyValue(Me.ItemModel.TuitionApplicant, Value, "TuitionApplicant") Then
+        If Me.ChangePropertyValue(Me.ItemModel.Owner, Value, "TuitionApplicant") Then
             Me.RaisePropertyChanged("TuitionApplicant")
         End If
         Me.ItemModel.MarkAsModified()

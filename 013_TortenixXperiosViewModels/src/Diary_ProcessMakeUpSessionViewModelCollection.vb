@@ -86,7 +86,7 @@ Public Class Diary_ProcessMakeUpSessionViewModelCollection
         ' Reached only on success, so a failed reply leaves the previous items in place.
         Me.VmList.Clear()
 
-        For Each MS In ServerReply.ModelList
+        For Each MS As Diary_ProcessMakeUpSessionModel In ServerReply.ModelList
             ' Attaching in the constructor is what puts each item into VmList. Items load one
             ' after another, each awaited before the next is built.
             Dim VM As Diary_ProcessMakeUpSessionViewModel = New Diary_ProcessMakeUpSessionViewModel(Me, True) With {.ItemModel = MS}

@@ -99,9 +99,8 @@ Public Partial Class Diary_SelectInForceDiaryForActivityAcademicYearStartDateVie
     ''' <param name="AsAtDate">The AsAtDate Date.</param>
     ''' <returns>A ServerReplyContext.</returns>
     Public Overridable Async Function GetItemsAsync(ByVal ActivityPlan As Global.System.Guid, ByVal AcademicYear As Global.System.Guid, ByVal AsAtDate As Date) As Task(Of ServerModelListReplyContext(Of Diary_SelectInForceDiaryForActivityAcademicYearStartDateModel))
-        ' A new proxy is made per call, using this collection's UseMaster setting and without
-        ' transaction auto-renewal.
-        Dim ServerReply As ServerModelListReplyContext(Of Diary_SelectInForceDiaryForActivityAcademicYearStartDateModel) = Await New DiaryProxy(UseMaster:=Me.UseMaster, AutoRenewTransaction:=False).SelectInForceDiaryForActivityAcademicYearStartDateAsync(ActivityPlan, AcademicYear, AsAtDate)
+        ' A new proxy is made per call, using this collection's UseMaster setting.
+        Dim ServerReply As ServerModelListReplyContext(Of Diary_SelectInForceDiaryForActivityAcademicYearStartDateModel) = Await New DiaryProxy(Me.UseMaster, False).SelectInForceDiaryForActivityAcademicYearStartDateAsync(ActivityPlan, AcademicYear, AsAtDate)
         Await LoadListAsync(ServerReply)
         ' The reply is returned even when it failed, so callers can check Success themselves.
         Return ServerReply
@@ -115,8 +114,6 @@ Public Partial Class Diary_SelectInForceDiaryForActivityAcademicYearStartDateVie
 #Region "Collection Data Population"
 
     Private Async Function LoadListAsync(ServerReply As ServerModelListReplyContext(Of Diary_SelectInForceDiaryForActivityAcademicYearStartDateModel)) As Task
-        ' The reply is kept before the Success check, so a failed reply is also recorded.
-        Me.LastServerReplyContext = ServerReply
         If ServerReply.Success Then
             ' The list is cleared only on success, so a failed load leaves the earlier entries in
             ' place.

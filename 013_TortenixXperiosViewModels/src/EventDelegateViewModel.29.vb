@@ -26,10 +26,6 @@ Public Partial Class EventDelegateViewModel
         ParentCollection.ContactLedgerViewModelCollection.CurrentListViewModel = RelatedInvoices.FirstOrDefault
     End Sub
 
-    Private Async Sub LoadPupilActivity()
-        Dim _sr = Await GetPupilActivityAsync()
-    End Sub
-
     Private Async Sub LoadEventEvidence()
         Dim _sr = Await LoadLookupEventEvidenceAsync()
     End Sub

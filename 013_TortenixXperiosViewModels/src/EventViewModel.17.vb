@@ -38,8 +38,8 @@ Partial Public Class EventViewModel
 
     'Issue #538 Block All Communication
     <VSEditor(
-        TableName:="tblContact",
-        FieldName:="BlockAllCommunication"
+        "tblContact",
+        "BlockAllCommunication"
     )>
     Public ReadOnly Property ApprovedBy_BlockAllCommunication As Boolean
         Get
@@ -58,7 +58,7 @@ Partial Public Class EventViewModel
             ' A label defined for the user takes precedence. Otherwise the language string is
             ' used, with the English text as the fallback.
             If Not UserGetLabelDsc(NameOf(ApprovedBy_BlockAllCommunication), RetVal) Then
-                RetVal = XperiosLanguage.GetLanguageString("BlockAllCommunication", "Block All Communication",)
+                RetVal = XperiosLanguage.GetLanguageString("BlockAllCommunication", "Block All Communication")
             End If
             Return RetVal
         End Get
@@ -83,8 +83,8 @@ Partial Public Class EventViewModel
     Public ReadOnly Property ApprovedBy_Archive_Label As String
         Get
             Dim RetVal As String = ""
-            If Not UserGetLabelDsc(NameOf(ApprovedBy_Archive), RetVal) Then
-                RetVal = XperiosLanguage.GetLanguageString("Archive", "Archive",)
+            If Not UserGetLabelDsc("ApprovedBy_Archive", RetVal) Then
+                RetVal = XperiosLanguage.GetLanguageString("Archive", "Archive")
             End If
             Return RetVal
         End Get
@@ -92,7 +92,7 @@ Partial Public Class EventViewModel
 
     Public ReadOnly Property ApprovedBy_Archive_Visible As Boolean
         Get
-            Select Case UserCodeCheckVisibility(NameOf(ApprovedBy_Archive))
+            Select Case UserCodeCheckVisibility("ApprovedBy_Archive")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -107,8 +107,8 @@ Partial Public Class EventViewModel
     End Property
 
     <VSEditor(
-    TableName:="tblVATCode",
-    FieldName:="VATCodeDsc",
+    "tblVATCode",
+    "VATCodeDsc",
     MaxLength:=30
 )>
     Public ReadOnly Property VATCode_VATCodeDsc As String
@@ -127,7 +127,7 @@ Partial Public Class EventViewModel
         Get
             Dim RetVal As String = ""
             If Not UserGetLabelDsc(NameOf(VATCode_VATCodeDsc), RetVal) Then
-                RetVal = XperiosLanguage.GetLanguageString("VATCodeDsc", "VATCode",)
+                RetVal = XperiosLanguage.GetLanguageString("VATCodeDsc", "VATCode")
             End If
             Return RetVal
         End Get
@@ -157,8 +157,8 @@ Partial Public Class EventViewModel
     End Property
 
     <VSEditor(
-    TableName:="tblVATCode",
-    FieldName:="VATRate"
+    "tblVATCode",
+    "VATRate"
 )>
     Public ReadOnly Property VATCode_VATRate As Decimal
         Get
@@ -185,7 +185,7 @@ Partial Public Class EventViewModel
         Get
             Dim RetVal As String = ""
             If Not UserGetLabelDsc(NameOf(VATCode_VATRate), RetVal) Then
-                RetVal = XperiosLanguage.GetLanguageString("VATRate", "VATRate",)
+                RetVal = XperiosLanguage.GetLanguageString("VATRate", "VATRate")
             End If
             Return RetVal
         End Get
@@ -214,8 +214,8 @@ Partial Public Class EventViewModel
     End Property
 
     <VSEditor(
-    TableName:="tblVATCode",
-    FieldName:="VATCodeRef",
+    "tblVATCode",
+    "VATCodeRef",
     MaxLength:=30
 )>
     Public ReadOnly Property VATCode_VATCodeRef As String
@@ -230,7 +230,7 @@ Partial Public Class EventViewModel
         Get
             Dim RetVal As String = ""
             If Not UserGetLabelDsc(NameOf(VATCode_VATCodeRef), RetVal) Then
-                RetVal = XperiosLanguage.GetLanguageString("VATCodeRef", "VATCode Ref",)
+                RetVal = XperiosLanguage.GetLanguageString("VATCodeRef", "VATCode Ref")
             End If
             Return RetVal
         End Get
@@ -259,8 +259,8 @@ Partial Public Class EventViewModel
     Public ReadOnly Property VATCode_Archive_Label As String
         Get
             Dim RetVal As String = ""
-            If Not UserGetLabelDsc(NameOf(VATCode_Archive), RetVal) Then
-                RetVal = XperiosLanguage.GetLanguageString("Archive", "Archive",)
+            If Not UserGetLabelDsc("VATCode_Archive", RetVal) Then
+                RetVal = XperiosLanguage.GetLanguageString("Archive", "Archive")
             End If
             Return RetVal
         End Get
@@ -268,7 +268,7 @@ Partial Public Class EventViewModel
 
     Public ReadOnly Property VATCode_Archive_Visible As Boolean
         Get
-            Select Case UserCodeCheckVisibility(NameOf(VATCode_Archive))
+            Select Case UserCodeCheckVisibility("VATCode_Archive")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -717,13 +717,10 @@ Partial Public Class EventViewModel
         End Select
     End Function
 
-    Public Overrides Function GetAvailableLK(Of ListType As Class)() As IEnumerable(Of ListType)
+    Public Overrides Function GetAvailableLK(Of ListType As ILKBaseViewModel)() As IEnumerable(Of ListType)
         If GetType(ListType) Is GetType(LKServiceTypeViewModel) AndAlso ServiceTypeLK IsNot Nothing Then
             ' Archived service types are never offered for selection.
             Return CType(Me.ServiceTypeLK.Where(Function(x) x.Archive = False), IEnumerable(Of ListType))
-        ElseIf GetType(ListType) Is GetType(LKVenueRoomViewModel) AndAlso VenueRoomLK IsNot Nothing Then
-            ' Rooms are limited to unarchived rooms of the event's current venue.
-            Return CType(Me.VenueRoomLK.Where(Function(x) x.Archive = False AndAlso x.VenueCode = VenueCode_VenueCodeLK.VenueCode), IEnumerable(Of ListType))
         Else
             ' Any other list type returns Nothing, not an empty list.
             Return Nothing

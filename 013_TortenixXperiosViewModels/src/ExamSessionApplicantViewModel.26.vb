@@ -34,22 +34,11 @@ Partial Public Class ExamSessionApplicantViewModel
     End Function
 
 
-    Public Overrides Async Function GetPupilActivityAsync() As Task(Of ServerReplyContext)
-        Dim LServerReplyContext As ServerReplyContext = Await MyBase.GetPupilActivityAsync()
-
-        Return LServerReplyContext
-    End Function
-
 
     Public Overrides Function IncludeInFilteredList() As Boolean
         Return (Status = "A" OrElse Status = "R" OrElse Status = "M")
     End Function
 
-
-    Protected Friend Overrides Async Function CalculateValuesAsync() As Task(Of ServerReplyContext)
-        Dim LServerReplyContext As ServerReplyContext = Await MyBase.CalculateValuesAsync()
-        Return LServerReplyContext
-    End Function
 
 #Region "ServiceType_ServiceTypeModel"
 

@@ -477,7 +477,7 @@ Partial Public Class ExamSessionApplicantViewModelCollection
 
 #End Region
 
-    Public Overrides Sub IncrementUpdateStages()
+    Public Sub IncrementUpdateStages()
         ' With no root view model there is nothing to increment, so pending changes in this list
         ' are not reported at all.
         If Not Me.RootViewModel Is Nothing Then

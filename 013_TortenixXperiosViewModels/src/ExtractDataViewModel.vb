@@ -757,7 +757,7 @@ Public Class ExtractDataViewModel
 #End Region
 
 #Region "Standard Email Message"
-    Public Overrides Async Function SendMessageAsync(CommunicationMode As CommunicationsViewModel.CommunicationModeEnum) As Task
+    Public Async Function SendMessageAsync(CommunicationMode As CommunicationsViewModel.CommunicationModeEnum) As Task
         Dim CommViewModel As New CommunicationsViewModel(Me, Me, CommunicationMode)
         CommViewModel.DefineStandardContactList()
         ' These two queries get email templates and a fixed subject. If the templates fail to

@@ -13,21 +13,21 @@ Public Partial Class GroupMemberViewModel
 
 #Region "Aggregate Property Rules"
 
-    Public Overrides Async Function EnsureTerm3InvoiceLineID_DLInvoiceLineLKLoadedAsync() As System.Threading.Tasks.Task
-        'just call the base version
-        Await MyBase.EnsureTerm3InvoiceLineID_DLInvoiceLineLKLoadedAsync
+    Public Async Function EnsureTerm3InvoiceLineID_DLInvoiceLineLKLoadedAsync() As System.Threading.Tasks.Task
+        ' Loads through the term's lookup loader (LookupTerm3InvoiceLine); with no line linked there is nothing to load.
+        If Term3InvoiceLineID.HasValue Then Await LookupTerm3InvoiceLine(Term3InvoiceLineID.Value)
     End Function
-    Public Overrides Async Function EnsureTerm4InvoiceLineID_DLInvoiceLineLKLoadedAsync() As System.Threading.Tasks.Task
-        'just call the base version
-        Await MyBase.EnsureTerm4InvoiceLineID_DLInvoiceLineLKLoadedAsync
+    Public Async Function EnsureTerm4InvoiceLineID_DLInvoiceLineLKLoadedAsync() As System.Threading.Tasks.Task
+        ' Loads through the term's lookup loader (LookupTerm4InvoiceLine); with no line linked there is nothing to load.
+        If Term4InvoiceLineID.HasValue Then Await LookupTerm4InvoiceLine(Term4InvoiceLineID.Value)
     End Function
-    Public Overrides Async Function EnsureTerm5InvoiceLineID_DLInvoiceLineLKLoadedAsync() As System.Threading.Tasks.Task
-        'just call the base version
-        Await MyBase.EnsureTerm5InvoiceLineID_DLInvoiceLineLKLoadedAsync
+    Public Async Function EnsureTerm5InvoiceLineID_DLInvoiceLineLKLoadedAsync() As System.Threading.Tasks.Task
+        ' Loads through the term's lookup loader (LookupTerm5InvoiceLine); with no line linked there is nothing to load.
+        If Term5InvoiceLineID.HasValue Then Await LookupTerm5InvoiceLine(Term5InvoiceLineID.Value)
     End Function
-    Public Overrides Async Function EnsureTerm6InvoiceLineID_DLInvoiceLineLKLoadedAsync() As System.Threading.Tasks.Task
-        'just call the base version
-        Await MyBase.EnsureTerm6InvoiceLineID_DLInvoiceLineLKLoadedAsync
+    Public Async Function EnsureTerm6InvoiceLineID_DLInvoiceLineLKLoadedAsync() As System.Threading.Tasks.Task
+        ' Loads through the term's lookup loader (LookupTerm6InvoiceLine); with no line linked there is nothing to load.
+        If Term6InvoiceLineID.HasValue Then Await LookupTerm6InvoiceLine(Term6InvoiceLineID.Value)
     End Function
 
 

@@ -270,9 +270,6 @@ Partial Public Class GroupMemberViewModel
     Public Overrides Function IncludeInFilteredList() As Boolean
         Return (Me.Status <> "C") AndAlso (Me.Status <> "Z")
     End Function
-    Public Overrides Async Function GetPupilActivityAsync() As Task(Of ServerReplyContext)
-        Return Await MyBase.GetPupilActivityAsync
-    End Function
 
 
 End Class

@@ -49,10 +49,6 @@ Partial Class GroupMemberViewModel
 
 #Region "PupilActivity"
 
-    Public Async Function LoadPupilActivity() As Task
-        Dim result As ServerReplyContext = Await GetPupilActivityAsync()
-    End Function
-
 
     Public Async Function LoadLookupDLInvoice() As Task
         Dim result As ServerReplyContext = Await LoadLookupDLInvoiceAsync()

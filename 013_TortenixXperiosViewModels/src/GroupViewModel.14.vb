@@ -851,7 +851,7 @@ Partial Public Class GroupViewModel
                 ' and sorted by SubjectDsc. Example: if Violin, Cello and Piano are available and
                 ' Violin is already on the group, the result is Cello, Piano. A new list is built
                 ' on every read.
-                Return Me.AvailableSubjectLK.Where(Function(c) Not Me.GroupSubjectViewModelCollection.VmList.Any(Function(d) d.SubjectID = c.DataItem.SubjectID)).OrderBy(Function(e) e.SubjectDsc).ToList
+                Return Me.AvailableSubjectLK.Where(Function(c) Not Me.GroupSubjectViewModelCollection.VmList.Any(Function(d) d.Subject = c.ID)).OrderBy(Function(e) e.SubjectDsc).ToList
             End If
             ' Returns Nothing, not an empty list, until both the available subjects and the
             ' group's subjects are loaded.

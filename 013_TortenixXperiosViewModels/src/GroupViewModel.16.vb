@@ -18,7 +18,7 @@ Partial Public Class GroupViewModel
   Private Function IsSubjectSelectable(x As LKSubjectViewModel) As Boolean
     'define a filter for SubjectDetail records that are allowed to be selected.
 
-    Return Not (From _checkitem In GroupSubjectViewModelCollection.VmFilteredList Where _checkitem.SubjectID = x.ID).Any
+    Return Not (From _checkitem In GroupSubjectViewModelCollection.VmFilteredList Where _checkitem.Subject = x.ID).Any
 
   End Function
 

@@ -99,7 +99,7 @@ Public Class LKAuditionApplicantItemViewModelCollection
         Return Await Task.FromResult(New ServerReplyContext)
     End Function
 
-    Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "") As Tasks.Task(Of ServerReplyContext)
+    Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "") As Task(Of ServerReplyContext)
         Dim replyContext = Await New AuditionApplicantItemProxy().AuditionApplicantItemLookupAsync(Predicate)
 
         If Not replyContext.Success Then
@@ -123,7 +123,7 @@ Public Class LKAuditionApplicantItemViewModelCollection
         Return replyContext
     End Function
 
-    Public Overrides Async Function SetSelectedAsync(Index As Integer) As Tasks.Task
+    Public Overrides Async Function SetSelectedAsync(Index As Integer) As Task
         If Index = -1 Then
             ' Index -1 selects the first visible entry that is not archived.
             Await Me.SetCurrentLKViewModelAsync((From x In Me.VMFilteredLK Where x.ShowItem And Not x.Archive).FirstOrDefault)

@@ -22,11 +22,7 @@ Public Class LKAuditionGenreViewModel
         End Set
     End Property
 
-    ''' <summary>
-    ''' Overloads hides the base ID. A caller holding an LKBaseViewModel reference gets the base
-    ''' member.
-    ''' </summary>
-    Public Overloads ReadOnly Property ID As Guid
+    Public Overrides ReadOnly Property ID As Guid
         Get
             ' In design mode, or before a model is loaded, this returns the all-zero Guid instead
             ' of reading through Nothing.

@@ -73,7 +73,7 @@ Public Class LKAuditionGenreViewModelCollection
     Private Sub ListChanged(sender As Object, e As EventArgs)
     End Sub
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        Dim VMLKitem = VMLK.Where(Function(x) x.LookupRefID = ID).FirstOrDefault
+        Dim VMLKitem = VMLK.Where(Function(x) x.ID = ID).FirstOrDefault
         VMLKitem.LookupChanged("")
     End Sub
     Public Overrides Sub FilterChanged()

@@ -1462,6 +1462,50 @@ Public Class LKHireViewModel
 	End Property
 
 
+	' The hire's amounts as the lookup model carries them; the transferred-from and progressed-from groups read them.
+	Public ReadOnly Property RemissionAmt As Decimal
+		Get
+			If Bootstrapper.IsDesignMode = True OrElse LKHireModel Is Nothing Then Return 0
+			Return LKHireModel.RemissionAmt
+		End Get
+	End Property
+	Public ReadOnly Property SubsidyAmt As Decimal
+		Get
+			If Bootstrapper.IsDesignMode = True OrElse LKHireModel Is Nothing Then Return 0
+			Return LKHireModel.SubsidyAmt
+		End Get
+	End Property
+	Public ReadOnly Property SiblingDiscountType As String
+		Get
+			If Bootstrapper.IsDesignMode = True OrElse LKHireModel Is Nothing Then Return ""
+			Return LKHireModel.SiblingDiscountType
+		End Get
+	End Property
+	Public ReadOnly Property SiblingDiscountValue As Single
+		Get
+			If Bootstrapper.IsDesignMode = True OrElse LKHireModel Is Nothing Then Return 0
+			Return LKHireModel.SiblingDiscountValue
+		End Get
+	End Property
+	Public ReadOnly Property SiblingDiscount As Decimal
+		Get
+			If Bootstrapper.IsDesignMode = True OrElse LKHireModel Is Nothing Then Return 0
+			Return LKHireModel.SiblingDiscount
+		End Get
+	End Property
+	Public ReadOnly Property DeliveryAmt As Decimal
+		Get
+			If Bootstrapper.IsDesignMode = True OrElse LKHireModel Is Nothing Then Return 0
+			Return LKHireModel.DeliveryAmt
+		End Get
+	End Property
+	Public ReadOnly Property DeliveryVATValue As Decimal
+		Get
+			If Bootstrapper.IsDesignMode = True OrElse LKHireModel Is Nothing Then Return 0
+			Return LKHireModel.DeliveryVATValue
+		End Get
+	End Property
+
 	''' <summary>
 	''' Loads the hire record once. When a model is already present it returns a new
 	''' ServerReplyContext without contacting the server, even if the ID passed differs from the

@@ -113,4 +113,12 @@ Public Class LKTableViewModelCollection
         Return reply
     End Function
 
+    Public Overrides Async Function SetSelectedAsync(Index As Integer) As Task
+        If Index = -1 Then
+            Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.ShowItem And Not x.Archive).FirstOrDefault)
+        Else
+            Await SetCurrentLKViewModelAsync(VMFilteredLK.ElementAtOrDefault(Index))
+        End If
+    End Function
+
 End Class

@@ -182,7 +182,7 @@ Public Class LibraryItemLogViewModelCollection
     Next Model
   End Function
 
-  Public Overrides Async Function UpdateListAsync(Optional ObjectStateAction As ObjectStateActionEnum = ObjectStateActionEnum.All) As Task(Of ServerReplyContext)
+  Public Async Function UpdateListAsync(Optional ObjectStateAction As ObjectStateActionEnum = ObjectStateActionEnum.All) As Task(Of ServerReplyContext)
     Dim sb As New ServerReplyContext
     Dim SetProxy As New LibraryItemLogProxy(UseMaster)
     'Update Added and/or Modified

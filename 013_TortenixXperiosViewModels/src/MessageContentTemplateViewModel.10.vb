@@ -147,7 +147,7 @@ Partial Class MessageContentTemplateViewModel
                 If LKMessageContentTemplateViewModelCollection Is Nothing Then Return
                 If LKMessageContentTemplateViewModelCollection.VMLK Is Nothing Then Return
 
-                Dim LKMessageContentTemplateViewModelToUpdate As LKMessageContentTemplateViewModel = LKMessageContentTemplateViewModelCollection.VMLK.Where(Function(Item) Item.MessageContentTemplateID = Me.MessageContentTemplateID).FirstOrDefault
+                Dim LKMessageContentTemplateViewModelToUpdate As LKMessageContentTemplateViewModel = LKMessageContentTemplateViewModelCollection.VMLK.Where(Function(Item) Item.ID = Me.MessageContentTemplateID).FirstOrDefault
 
                 If LKMessageContentTemplateViewModelToUpdate Is Nothing Then Return
 
@@ -162,7 +162,7 @@ Partial Class MessageContentTemplateViewModel
 
             If LKMessageContentTemplateViewModelCollection IsNot Nothing Then
 
-                LKMessageContentTemplateViewModelToDelete = LKMessageContentTemplateViewModelCollection.VMLK.Where(Function(Item) Item.MessageContentTemplateID = Me.MessageContentTemplateID).FirstOrDefault
+                LKMessageContentTemplateViewModelToDelete = LKMessageContentTemplateViewModelCollection.VMLK.Where(Function(Item) Item.ID = Me.MessageContentTemplateID).FirstOrDefault
 
                 Dim LKMessageContentTemplateModel As LKMessageContentTemplateModel = LKMessageContentTemplateViewModelToDelete.LKMessageContentTemplateModel
 

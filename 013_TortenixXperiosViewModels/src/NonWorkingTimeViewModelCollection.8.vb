@@ -94,6 +94,9 @@ Partial Public Class NonWorkingTimeViewModelCollection
         Contact
         ServiceType
         Organisation
+        ' The pieces' further names for a contact's non-working time.
+        RecurrencePerson = Contact
+        ContactID = Contact
     End Enum
 
 End Class

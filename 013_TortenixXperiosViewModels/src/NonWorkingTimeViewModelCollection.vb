@@ -371,7 +371,7 @@ Partial Public Class NonWorkingTimeViewModelCollection
                         If NonWorkingTimeType = NonWorkingTimeTypeEnum.Organisation Then
                             ' For the organisation view, only the FromDate of each entry is
                             ' checked, across the whole unfiltered VmList.
-                            If VmList.Where(Function(x) x.FromDate.Date = ThisDay.DayDate.Value.Date).Any Then
+                            If VmList.Where(Function(x) x.FromDate.Date = ThisDay.DayDate.Date).Any Then
                                 ThisDay.NonWorkingTimeExists = True
                             End If
                         End If

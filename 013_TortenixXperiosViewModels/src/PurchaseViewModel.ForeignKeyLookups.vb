@@ -143,6 +143,34 @@ Partial Public Class PurchaseViewModel
         End Set
     End Property
 
+    Public Property ResourceGroup_ResourceGroupLK As LKResourceGroupViewModel
+        Get
+            If ResourceGroupLK Is Nothing Then Return Nothing
+            ' The cached entry is kept while its ID equals ResourceGroup; otherwise the list is searched again.
+            If m_ResourceGroup_ResourceGroupLK Is Nothing OrElse m_ResourceGroup_ResourceGroupLK.ID <> ResourceGroup Then
+                For Each lookupItem As LKResourceGroupViewModel In ResourceGroupLK
+                    If lookupItem.ID = ResourceGroup Then
+                        m_ResourceGroup_ResourceGroupLK = lookupItem
+                        Exit For
+                    End If
+                Next
+            End If
+            Return m_ResourceGroup_ResourceGroupLK
+        End Get
+        Set(value As LKResourceGroupViewModel)
+            ' Setting Nothing clears the cached entry and leaves ResourceGroup as it is.
+            m_ResourceGroup_ResourceGroupLK = value
+            If m_ResourceGroup_ResourceGroupLK IsNot Nothing AndAlso ResourceGroup <> m_ResourceGroup_ResourceGroupLK.ID Then
+                ResourceGroup = m_ResourceGroup_ResourceGroupLK.ID
+                If Attached Then
+                    ParentCollection.Modified = True
+                Else
+                    Modified = True
+                End If
+            End If
+        End Set
+    End Property
+
     Public Property ResourceType_ResourceTypeLK As LKResourceTypeViewModel
         Get
             If Not ResourceType.HasValue Then Return Nothing

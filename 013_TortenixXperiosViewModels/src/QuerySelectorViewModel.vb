@@ -277,7 +277,7 @@ Public Class QuerySelectorViewModel
                 ' without reaching the base class.
                 Dim m_SelectedLKQueryGuid As Guid
                 If Guid.TryParse(Param, m_SelectedLKQueryGuid) = True Then
-                    SelectedLKQueryViewModel = LKQueryViewModelList.Where(Function(x) x.LKQueryModel.LKQueryGuid = m_SelectedLKQueryGuid).FirstOrDefault
+                    SelectedLKQueryViewModel = LKQueryViewModelList.Where(Function(x) x.LKQueryModel.QueryID = m_SelectedLKQueryGuid).FirstOrDefault
                 End If
         End Select
 

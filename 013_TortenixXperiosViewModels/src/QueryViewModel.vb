@@ -1451,7 +1451,7 @@ Public Class QueryViewModel
                             If LKQueryViewModelCollection IsNot Nothing AndAlso LKQueryViewModelCollection.VMLK IsNot Nothing Then
                                 ' Matches by QueryID. If the record is not in the list, nothing is
                                 ' added on a modify.
-                                Dim LKVVM As LKQueryViewModel = LKQueryViewModelCollection.VMLK.Where(Function(m) m.QueryID = QueryID).FirstOrDefault
+                                Dim LKVVM As LKQueryViewModel = LKQueryViewModelCollection.VMLK.Where(Function(m) m.LKQueryModel.QueryID = QueryID).FirstOrDefault
                                 If LKVVM IsNot Nothing Then
                                     LKVVM.LKQueryModel = LKVM
                                 End If
@@ -1464,7 +1464,7 @@ Public Class QueryViewModel
             ' On delete, the list entry is removed before the server sync delete is sent.
             Dim LKVVM As LKQueryViewModel = Nothing
             If LKQueryViewModelCollection IsNot Nothing Then
-                LKVVM = LKQueryViewModelCollection.VMLK.Where(Function(m) m.QueryID = QueryID).FirstOrDefault
+                LKVVM = LKQueryViewModelCollection.VMLK.Where(Function(m) m.LKQueryModel.QueryID = QueryID).FirstOrDefault
                 Dim VLKVM As LKQueryModel = LKVVM.LKQueryModel
                 LKQueryViewModelCollection.VMLK.Remove(LKVVM)
                 ' If the filtered list is empty after removal, the current item is cleared.

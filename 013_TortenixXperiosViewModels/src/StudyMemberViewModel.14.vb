@@ -75,7 +75,7 @@ Partial Public Class StudyMemberViewModel
 	End Function
 
 
-	Public Overloads Async Function GetItemAsync(studyMemberId As Integer, dependantsMask As Integer) As Task(Of ServerReplyContext)
+	Public Overrides Async Function GetItemAsync(studyMemberId As Guid, Optional dependantsMask As Integer = 0) As Task(Of ServerReplyContext)
 		Me.IncludeDependantsMask = dependantsMask
 		' Returns without reloading when no update is required.
 		If Not Await UpdateRequiredAsync() Then

@@ -64,7 +64,7 @@ Partial Public Class StudyMemberViewModel
 	
 	<VSEditor("tblStudyMember", "LeaveRequestInfo", MaxLength:=255)>
 	_
-	Public Property PreviousStudyMember_LeaveRequestInfo As String
+	Public ReadOnly Property PreviousStudyMember_LeaveRequestInfo As String
 		Get
 			If Bootstrapper.IsDesignMode AndAlso Me.IsLoadingFull = False Then
 				Return "(LeaveRequestInfo Value)"
@@ -75,13 +75,6 @@ Partial Public Class StudyMemberViewModel
 			End If
 			Return vm.LeaveRequestInfo
 		End Get
-		Set(ByVal Value As String)
-			Dim vm As LKStudyMemberViewModel = Me.PreviousStudyMember_StudyMemberLK
-			If vm Is Nothing = True Then
-				Exit Property
-			End If
-			vm.LeaveRequestInfo = Value
-		End Set
 	End Property
 	
 	Public ReadOnly Property PreviousStudyMember_LeaveRequestInfo_Label As String
@@ -124,7 +117,7 @@ Partial Public Class StudyMemberViewModel
 	
 	<VSEditor("tblStudyMember", "LeaveReason")>
 	_
-	Public Property PreviousStudyMember_LeaveReason As Nullable(Of Guid)
+	Public ReadOnly Property PreviousStudyMember_LeaveReason As Nullable(Of Guid)
 		Get
 			If Bootstrapper.IsDesignMode AndAlso Me.IsLoadingFull = False Then
 				Dim guidValue As Guid = Guid.Parse("00000000-0000-0000-0000-000000000000")
@@ -136,13 +129,6 @@ Partial Public Class StudyMemberViewModel
 			End If
 			Return vm.LeaveReason
 		End Get
-		Set(ByVal Value As Nullable(Of Guid))
-			Dim vm As LKStudyMemberViewModel = Me.PreviousStudyMember_StudyMemberLK
-			If vm Is Nothing = True Then
-				Exit Property
-			End If
-			vm.LeaveReason = Value
-		End Set
 	End Property
 	
 	Public ReadOnly Property PreviousStudyMember_LeaveReason_Label As String
@@ -185,7 +171,7 @@ Partial Public Class StudyMemberViewModel
 	
 	<VSEditor("tblStudyMember", "LeaveReasonInfo", MaxLength:=255)>
 	_
-	Public Property PreviousStudyMember_LeaveReasonInfo As String
+	Public ReadOnly Property PreviousStudyMember_LeaveReasonInfo As String
 		Get
 			If Bootstrapper.IsDesignMode AndAlso Me.IsLoadingFull = False Then
 				Return "(LeaveReasonInfo Value)"
@@ -196,13 +182,6 @@ Partial Public Class StudyMemberViewModel
 			End If
 			Return vm.LeaveReasonInfo
 		End Get
-		Set(ByVal Value As String)
-			Dim vm As LKStudyMemberViewModel = Me.PreviousStudyMember_StudyMemberLK
-			If vm Is Nothing = True Then
-				Exit Property
-			End If
-			vm.LeaveReasonInfo = Value
-		End Set
 	End Property
 	
 	Public ReadOnly Property PreviousStudyMember_LeaveReasonInfo_Label As String
@@ -245,7 +224,7 @@ Partial Public Class StudyMemberViewModel
 	
 	<VSEditor("tblStudyMember", "FinishDate")>
 	_
-	Public Property PreviousStudyMember_FinishDate As Nullable(Of Date)
+	Public ReadOnly Property PreviousStudyMember_FinishDate As Nullable(Of Date)
 		Get
 			If Bootstrapper.IsDesignMode AndAlso Me.IsLoadingFull = False Then
 				Dim dtValue As Date = CType("01-Jan-2000", Date)
@@ -257,13 +236,6 @@ Partial Public Class StudyMemberViewModel
 			End If
 			Return vm.FinishDate
 		End Get
-		Set(ByVal Value As Nullable(Of Date))
-			Dim vm As LKStudyMemberViewModel = Me.PreviousStudyMember_StudyMemberLK
-			If vm Is Nothing = True Then
-				Exit Property
-			End If
-			vm.FinishDate = Value
-		End Set
 	End Property
 	
 	Public ReadOnly Property PreviousStudyMember_FinishDate_Formatted As String
@@ -319,7 +291,7 @@ Partial Public Class StudyMemberViewModel
 	
 	<VSEditor("tblStudyMember", "InvoiceTransID")>
 	_
-	Public Property PreviousStudyMember_InvoiceTransID As Nullable(Of Guid)
+	Public ReadOnly Property PreviousStudyMember_InvoiceTransID As Nullable(Of Guid)
 		Get
 			If Bootstrapper.IsDesignMode AndAlso Me.IsLoadingFull = False Then
 				Dim guidValue As Guid = Guid.Parse("00000000-0000-0000-0000-000000000000")
@@ -331,13 +303,6 @@ Partial Public Class StudyMemberViewModel
 			End If
 			Return vm.InvoiceTransID
 		End Get
-		Set(ByVal Value As Nullable(Of Guid))
-			Dim vm As LKStudyMemberViewModel = Me.PreviousStudyMember_StudyMemberLK
-			If vm Is Nothing = True Then
-				Exit Property
-			End If
-			vm.InvoiceTransID = Value
-		End Set
 	End Property
 	
 	Public ReadOnly Property PreviousStudyMember_InvoiceTransID_Label As String
@@ -380,7 +345,7 @@ Partial Public Class StudyMemberViewModel
 	
 	<VSEditor("tblStudyMember", "VATCode")>
 	_
-	Public Property PreviousStudyMember_VATCode As Nullable(Of Guid)
+	Public ReadOnly Property PreviousStudyMember_VATCode As Nullable(Of Guid)
 		Get
 			If Bootstrapper.IsDesignMode AndAlso Me.IsLoadingFull = False Then
 				Dim guidValue As Guid = Guid.Parse("00000000-0000-0000-0000-000000000000")
@@ -392,16 +357,6 @@ Partial Public Class StudyMemberViewModel
 			End If
 			Return vm.VATCode
 		End Get
-		Set(ByVal Value As Nullable(Of Guid))
-			Dim vm As LKStudyMemberViewModel = Me.PreviousStudyMember_StudyMemberLK
-			If vm Is Nothing = True Then
-				Exit Property
-			End If
-			If Value Is Nothing = True Then
-				Exit Property
-			End If
-			vm.VATCode = CType(Value, Guid)
-		End Set
 	End Property
 	
 	Public ReadOnly Property PreviousStudyMember_VATCode_Label As String
@@ -444,7 +399,7 @@ Partial Public Class StudyMemberViewModel
 	
 	<VSEditor("tblStudyMember", "VATRate")>
 	_
-	Public Property PreviousStudyMember_VATRate As Single
+	Public ReadOnly Property PreviousStudyMember_VATRate As Single
 		Get
 			If Bootstrapper.IsDesignMode AndAlso Me.IsLoadingFull = False Then
 				Dim sngValue As Single = CType(1, Single)
@@ -456,13 +411,6 @@ Partial Public Class StudyMemberViewModel
 			End If
 			Return vm.VATRate
 		End Get
-		Set(ByVal Value As Single)
-			Dim vm As LKStudyMemberViewModel = Me.PreviousStudyMember_StudyMemberLK
-			If vm Is Nothing = True Then
-				Exit Property
-			End If
-			vm.VATRate = Value
-		End Set
 	End Property
 	
 	Public ReadOnly Property PreviousStudyMember_VATRate_Formatted As String
@@ -515,7 +463,7 @@ Partial Public Class StudyMemberViewModel
 	
 	<VSEditor("tblStudyMember", "OfferDate")>
 	_
-	Public Property PreviousStudyMember_OfferDate As Nullable(Of Date)
+	Public ReadOnly Property PreviousStudyMember_OfferDate As Nullable(Of Date)
 		Get
 			If Bootstrapper.IsDesignMode AndAlso Me.IsLoadingFull = False Then
 				Dim dtValue As Date = CType("01-Jan-2000", Date)
@@ -527,13 +475,6 @@ Partial Public Class StudyMemberViewModel
 			End If
 			Return vm.OfferDate
 		End Get
-		Set(ByVal Value As Nullable(Of Date))
-			Dim vm As LKStudyMemberViewModel = Me.PreviousStudyMember_StudyMemberLK
-			If vm Is Nothing = True Then
-				Exit Property
-			End If
-			vm.OfferDate = Value
-		End Set
 	End Property
 	
 	Public ReadOnly Property PreviousStudyMember_OfferDate_Formatted As String
@@ -589,7 +530,7 @@ Partial Public Class StudyMemberViewModel
 	
 	<VSEditor("tblStudyMember", "InviteDate")>
 	_
-	Public Property PreviousStudyMember_InviteDate As Nullable(Of Date)
+	Public ReadOnly Property PreviousStudyMember_InviteDate As Nullable(Of Date)
 		Get
 			If Bootstrapper.IsDesignMode AndAlso Me.IsLoadingFull = False Then
 				Dim dtValue As Date = CType("01-Jan-2000", Date)
@@ -601,13 +542,6 @@ Partial Public Class StudyMemberViewModel
 			End If
 			Return vm.InviteDate
 		End Get
-		Set(ByVal Value As Nullable(Of Date))
-			Dim vm As LKStudyMemberViewModel = Me.PreviousStudyMember_StudyMemberLK
-			If vm Is Nothing = True Then
-				Exit Property
-			End If
-			vm.InviteDate = Value
-		End Set
 	End Property
 	
 	Public ReadOnly Property PreviousStudyMember_InviteDate_Formatted As String
@@ -663,7 +597,7 @@ Partial Public Class StudyMemberViewModel
 	
 	<VSEditor("tblStudyMember", "AcceptDate")>
 	_
-	Public Property PreviousStudyMember_AcceptDate As Nullable(Of Date)
+	Public ReadOnly Property PreviousStudyMember_AcceptDate As Nullable(Of Date)
 		Get
 			If Bootstrapper.IsDesignMode AndAlso Me.IsLoadingFull = False Then
 				Dim dtValue As Date = CType("01-Jan-2000", Date)
@@ -675,13 +609,6 @@ Partial Public Class StudyMemberViewModel
 			End If
 			Return vm.AcceptDate
 		End Get
-		Set(ByVal Value As Nullable(Of Date))
-			Dim vm As LKStudyMemberViewModel = Me.PreviousStudyMember_StudyMemberLK
-			If vm Is Nothing = True Then
-				Exit Property
-			End If
-			vm.AcceptDate = Value
-		End Set
 	End Property
 	
 	Public ReadOnly Property PreviousStudyMember_AcceptDate_Formatted As String
@@ -737,7 +664,7 @@ Partial Public Class StudyMemberViewModel
 	
 	<VSEditor("tblStudyMember", "OfferInfo", MaxLength:=10000)>
 	_
-	Public Property PreviousStudyMember_OfferInfo As String
+	Public ReadOnly Property PreviousStudyMember_OfferInfo As String
 		Get
 			If Bootstrapper.IsDesignMode AndAlso Me.IsLoadingFull = False Then
 				Return "(OfferInfo Value)"
@@ -748,13 +675,6 @@ Partial Public Class StudyMemberViewModel
 			End If
 			Return vm.OfferInfo
 		End Get
-		Set(ByVal Value As String)
-			Dim vm As LKStudyMemberViewModel = Me.PreviousStudyMember_StudyMemberLK
-			If vm Is Nothing = True Then
-				Exit Property
-			End If
-			vm.OfferInfo = Value
-		End Set
 	End Property
 	
 	Public ReadOnly Property PreviousStudyMember_OfferInfo_Label As String
@@ -797,7 +717,7 @@ Partial Public Class StudyMemberViewModel
 	
 	<VSEditor("tblStudyMember", "ChangeRequestDate")>
 	_
-	Public Property PreviousStudyMember_ChangeRequestDate As Nullable(Of Date)
+	Public ReadOnly Property PreviousStudyMember_ChangeRequestDate As Nullable(Of Date)
 		Get
 			If Bootstrapper.IsDesignMode AndAlso Me.IsLoadingFull = False Then
 				Dim dtValue As Date = CType("01-Jan-2000", Date)
@@ -809,13 +729,6 @@ Partial Public Class StudyMemberViewModel
 			End If
 			Return vm.ChangeRequestDate
 		End Get
-		Set(ByVal Value As Nullable(Of Date))
-			Dim vm As LKStudyMemberViewModel = Me.PreviousStudyMember_StudyMemberLK
-			If vm Is Nothing = True Then
-				Exit Property
-			End If
-			vm.ChangeRequestDate = Value
-		End Set
 	End Property
 	
 	Public ReadOnly Property PreviousStudyMember_ChangeRequestDate_Formatted As String
@@ -871,7 +784,7 @@ Partial Public Class StudyMemberViewModel
 	
 	<VSEditor("tblStudyMember", "ChangeRequestInfo", MaxLength:=1000)>
 	_
-	Public Property PreviousStudyMember_ChangeRequestInfo As String
+	Public ReadOnly Property PreviousStudyMember_ChangeRequestInfo As String
 		Get
 			If Bootstrapper.IsDesignMode AndAlso Me.IsLoadingFull = False Then
 				Return "(ChangeRequestInfo Value)"
@@ -882,13 +795,6 @@ Partial Public Class StudyMemberViewModel
 			End If
 			Return vm.ChangeRequestInfo
 		End Get
-		Set(ByVal Value As String)
-			Dim vm As LKStudyMemberViewModel = Me.PreviousStudyMember_StudyMemberLK
-			If vm Is Nothing = True Then
-				Exit Property
-			End If
-			vm.ChangeRequestInfo = Value
-		End Set
 	End Property
 	
 	Public ReadOnly Property PreviousStudyMember_ChangeRequestInfo_Label As String
@@ -931,7 +837,7 @@ Partial Public Class StudyMemberViewModel
 	
 	<VSEditor("tblStudyMember", "PreviousStudyMember")>
 	_
-	Public Property PreviousStudyMember_PreviousStudyMember As Nullable(Of Guid)
+	Public ReadOnly Property PreviousStudyMember_PreviousStudyMember As Nullable(Of Guid)
 		Get
 			If Bootstrapper.IsDesignMode AndAlso Me.IsLoadingFull = False Then
 				Dim guidValue As Guid = Guid.Parse("00000000-0000-0000-0000-000000000000")
@@ -943,13 +849,6 @@ Partial Public Class StudyMemberViewModel
 			End If
 			Return vm.PreviousStudyMember
 		End Get
-		Set(ByVal Value As Nullable(Of Guid))
-			Dim vm As LKStudyMemberViewModel = Me.PreviousStudyMember_StudyMemberLK
-			If vm Is Nothing = True Then
-				Exit Property
-			End If
-			vm.PreviousStudyMember = Value
-		End Set
 	End Property
 	
 	Public ReadOnly Property PreviousStudyMember_PreviousStudyMember_Label As String

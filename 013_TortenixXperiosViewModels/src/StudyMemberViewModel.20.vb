@@ -125,15 +125,6 @@ Partial Public Class StudyMemberViewModel
         m_UseAs = UseAsEnum.StudyMemberEntry
     End Sub
 
-    Private Sub PupilViewModelPropertyChanged(sender As Object, e As PropertyChangedEventArgs)
-        Select Case e.PropertyName
-            ' Consent visibility follows the pupil's consent collection, so it is re-raised when
-            ' that collection changes.
-            Case "ContactConsentViewModelCollection"
-                RaisePropertyChanged("PupilConsentDetails_Visible")
-        End Select
-    End Sub
-
     ''' <summary>
     ''' When the parent is a ServiceTypeViewModel, its lookup wins outright. Otherwise the match by
     ''' ID from the parent's list, or from this model's own list when there is no parent, is cached.

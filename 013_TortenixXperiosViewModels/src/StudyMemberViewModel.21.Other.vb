@@ -19,4 +19,23 @@ Public Partial Class StudyMemberViewModel
         Return MyBase.MyValidate(errorList, checkOtherObjects)
     End Function
 
+    Public Sub StudyMemberLookupItemByStudyMember_StudyMember_Populated(ID As System.Guid)
+        ' The grandparent collection must be a StudyMemberViewModelCollection, or this cast
+        ' throws. The ID argument is not used.
+        DirectCast(Me.ParentCollection.ParentCollection, StudyMemberViewModelCollection).RefreshStudyZero()
+
+    End Sub
+
+    Private m_ItemModel As StudyItemModel
+
+    Public ReadOnly Property Item As StudyItemModel
+        Get
+            Return m_ItemModel
+        End Get
+    End Property
+    Public ReadOnly Property Item_DisplayName As String
+        Get
+            Return Me.Item?.DisplayName
+        End Get
+    End Property
 End Class

@@ -54,13 +54,6 @@ Public Partial Class StudyMemberViewModel
 
     Private m_PreviousStudyMember_StudyMemberLK As LKStudyMemberViewModel
 
-    Public Sub StudyMemberLookupItemByStudyMember_StudyMember_Populated(ID As System.Guid)
-        ' The grandparent collection must be a StudyMemberViewModelCollection, or this cast
-        ' throws. The ID argument is not used.
-        DirectCast(Me.ParentCollection.ParentCollection, StudyMemberViewModelCollection).RefreshStudyZero()
-
-    End Sub
-
 
     Public Async Function LoadPreviousStudyMember_StudyMemberLKAsync() As Task
 
@@ -91,7 +84,7 @@ Public Partial Class StudyMemberViewModel
             ' Study items are held on the parent collection, so all members share them. They are
             ' loaded once, using the Study of whichever member gets here first.
             If .StudyItemViewModelCollection Is Nothing Then
-                .StudyItemViewModelCollection = New StudyItemViewModelCollection(Me.ParentCollection.ParentViewModel, Me.ParentCollection.ParentContainerViewModel, Me, True)
+                .StudyItemViewModelCollection = New StudyItemViewModelCollection(Me.ParentCollection.ParentViewModel, Me, True)
                 Dim loadResponse = Await .StudyItemViewModelCollection.GetItemsByStudyAsync(Me.Study)
                 ' If the study items fail to load, this returns early and the member's items are
                 ' not loaded.
@@ -102,7 +95,7 @@ Public Partial Class StudyMemberViewModel
             End If
         End With
         ' Without refresh, an existing item collection is kept and not reloaded.
-        Dim studyMemberItemResponse = Await Me.LoadStudyMemberItemsAsync
+        Dim studyMemberItemResponse = Await Me.GetStudyMemberItemViewModelsAsync()
         If Not studyMemberItemResponse.Success Then
             DisplayErrorMessage("LoadAsync Study Member Items", studyMemberItemResponse.ErrorContext.Message)
         Else
@@ -145,18 +138,6 @@ Public Partial Class StudyMemberViewModel
 #End Region
 
 #Region " Properties and Methods "
-    Private m_ItemModel As StudyItemModel
-
-    Public ReadOnly Property Item As StudyItemModel
-        Get
-            Return m_ItemModel
-        End Get
-    End Property
-    Public ReadOnly Property Item_DisplayName As String
-        Get
-            Return Me.Item?.DisplayName
-        End Get
-    End Property
 
 
     Private m_OnHandCount As Integer

@@ -6,28 +6,13 @@ Imports Tortenix.Xperios.DataProxy
 Partial Public Class StudyMemberViewModel
     Implements ITaskPanelViewModel
 
-    Public Overrides Async Function GetItemAsync() As Task(Of ServerReplyContext)
-        Dim retVal As ServerReplyContext
 
-        ' Loads only when nothing is held yet, using dependants mask 0; an existing ItemModel
-        ' is kept and an empty reply is returned.
-        If Me.ItemModel Is Nothing Then
-            retVal = Await Me.GetItemAsync(0)
-        Else
-            retVal = New ServerReplyContext()
-        End If
-
-        Return retVal
-
-    End Function
-
-
-    Public Overrides Async Function GetItemAsync(DependantsMask As Integer) As Task(Of ServerReplyContext)
+    Public Overrides Async Function GetItemAsync(Optional DependantsMask As Integer = 0) As Task(Of ServerReplyContext)
         Return Await Me.GetItemAsync(Me.StudyMember, DependantsMask)
     End Function
 
 
-    Protected Overrides Async Function AfterGetItemAsync() As Task(Of ServerReplyContext)
+    Public Overrides Async Function AfterGetItemAsync() As Task(Of ServerReplyContext)
         Return Await Task.FromResult(New ServerReplyContext())
     End Function
 

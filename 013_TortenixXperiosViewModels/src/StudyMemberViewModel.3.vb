@@ -246,7 +246,7 @@ Partial Public Class StudyMemberViewModel
 
 #Region "Constructors"
 
-    Public Sub New(ParentCollection As PupilActivityCollection, Attach As Boolean, ItemModel As IBaseModel, Optional LKViewModel As ILKBaseViewModel = Nothing, Optional ComplexViewModel As Boolean = False)
+    Public Sub New(ParentCollection As PupilActivityViewModelCollection, Attach As Boolean, ItemModel As IBaseModel, Optional LKViewModel As ILKBaseViewModel = Nothing, Optional ComplexViewModel As Boolean = False)
         MyBase.New()
         ' Set before InitialiseViewModel, which runs last so that it sees every value assigned
         ' here.
@@ -278,46 +278,11 @@ Partial Public Class StudyMemberViewModel
         ' is never replaced here, and a member key equal to Guid.Empty is answered without a
         ' server call.
         If ItemModel IsNot Nothing OrElse StudyMember = Guid.Empty Then
-            Return Await GetReplyContext()
+            Return New ServerReplyContext
         End If
         ' The literal 0 binds to the Int32 mask overload rather than the Guid one, so no ID is
         ' passed and no dependants are requested.
         Return Await GetItemAsync(0)
-    End Function
-
-    ''' <summary>
-    ''' Fetch the data model from the server asybnchronously
-    ''' </summary>
-    ''' <param name="IncludeDependantsMask">Bitmask that identifes other entities that will be included within the data returned by the server</param>
-    Public Overrides Async Function GetItemAsync(Optional IncludeDependantsMask As Int32 = 0) As Task(Of ServerReplyContext)
-        Dim ctx As ServerReplyContext
-        Dim ItemProxy As New StudyMemberProxy
-        ctx = Await TortenixDataSvr.LoadDependantDataAsync(ItemProxy, IncludeDependantsMask)
-        ' Linked tables are loaded only when a reply came back and only after the new model is
-        ' assigned.
-        If ctx Is Nothing Then
-            'Operation has been completed asynchronously
-            Return Nothing
-        End If
-        ' Single throws unless the proxy returns exactly one member, so an empty or duplicated
-        ' result surfaces as an exception here.
-        Me.ItemModel = ItemProxy.StudyMembers.Single
-        Await LoadLinkedTablesAsync()
-        Return ctx
-    End Function
-
-    Public Overrides Async Function GetItemAsync(ID As Guid, Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
-        Dim ctx As ServerReplyContext
-        Dim ItemProxy As New StudyMemberProxy
-        ctx = Await TortenixDataSvr.LoadDependantDataAsync(ItemProxy, ID, IncludeDependantsMask)
-        If ctx Is Nothing Then
-            'Operation has been completed asynchronously
-            Return Nothing
-        End If
-        ' Same rule as the mask-only overload: exactly one member must come back for this ID.
-        Me.ItemModel = ItemProxy.StudyMembers.Single
-        Await LoadLinkedTablesAsync()
-        Return ctx
     End Function
 
     ''' <summary>

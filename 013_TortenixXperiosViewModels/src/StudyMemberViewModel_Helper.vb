@@ -42,10 +42,6 @@ Partial Public Class StudyMemberViewModel
         Await Me.LoadStudyItemsAsync()
     End Function
 
-    Private Async Function LoadWebLinksChildAsync() As task
-        Dim wReply As ServerReplyContext = Await Me.LoadWebLinksAsync()
-    End Function
-
     Private Async Function LoadLookupDLInvoiceChildAsync() As task
 
         Await Me.LoadLookupDLInvoiceAsync()

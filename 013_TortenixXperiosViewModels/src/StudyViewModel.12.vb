@@ -126,7 +126,7 @@ Partial Public Class StudyViewModel
                     Dim lLoadResult = Await LoadStudyMembersAsync()
                 End If
                 For Each lItem As StudyMemberViewModel In StudyMemberViewModelCollection.VmList
-                    Dim lLoadItemResult = Await lItem.LoadStudyMemberItemsAsync(False)
+                    Dim lLoadItemResult = Await lItem.GetStudyMemberItemViewModelsAsync(True)
                     Dim lActiveItems = (From Item1 In lItem.StudyMemberItemViewModelCollection.VmList
                                         Select off(Item1)).Count
                     ' Any member with a count above zero blocks the removal, and nothing is

@@ -67,7 +67,7 @@ Partial Public Class StudyViewModel
         ' Only members with Status "E" are updated. Other members keep their costs.
         For Each cPupilActivityViewModel As StudyMemberViewModel In StudyMemberViewModelCollection.VmList.Where(Function(x As IPupilActivityViewModel) x.Status = "E")
 
-            Await cPupilActivityViewModel.LoadStudyMemberItemsAsync(False)
+            Await cPupilActivityViewModel.GetStudyMemberItemViewModelsAsync(True)
 
             For Each cStudyMemberItemViewModel As StudyMemberItemViewModel In cPupilActivityViewModel.StudyMemberItemViewModelCollection.VmList
 

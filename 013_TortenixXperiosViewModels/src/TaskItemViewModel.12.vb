@@ -875,11 +875,6 @@ Partial Public Class TaskItemViewModel
 #End Region
 
 
-    Public Async Function EnsureAssignedToContactID_ContactLKLoadedAsync() As Task
-        ' Loading the contact lookup is delegated entirely to the task item loader, so
-        ' AssignedToContactID_ContactLK is filled there and not here.
-        Await LKTaskItemLoaderAsync()
-    End Function
     Public Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
         ' Returns an empty reply without a server round trip once ItemModel is set. Calling this
         ' repeatedly loads the task at most once, and it never refreshes an item that is already

@@ -19,7 +19,7 @@ Partial Public Class TaskItemViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = XperiosModuleTypes.ViewModeTypeEnum.DataEntry Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.DataEntry Then
                         ' A missing contact lookup also leaves this without a value, so the field
                         ' is hidden in data entry mode.
                         Return Me.CompletedByContactID_ZendevioContactID.HasValue
@@ -66,7 +66,7 @@ Partial Public Class TaskItemViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = XperiosModuleTypes.ViewModeTypeEnum.DataEntry Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.DataEntry Then
                         ' An unset business type, or no contact at all, hides the field in data
                         ' entry mode. Other view modes show it empty.
                         Return Me.CompletedByContactID_BusinessType.HasValue
@@ -117,7 +117,7 @@ Partial Public Class TaskItemViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = XperiosModuleTypes.ViewModeTypeEnum.DataEntry Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.DataEntry Then
                         ' Comparing a Single with Nothing compares it with 0. A longitude of
                         ' exactly 0 therefore counts as empty and is hidden in data entry mode.
                         Return Not (Me.CompletedByContactID_Longitude = Nothing)
@@ -165,7 +165,7 @@ Partial Public Class TaskItemViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = XperiosModuleTypes.ViewModeTypeEnum.DataEntry Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.DataEntry Then
                         ' A latitude of exactly 0 equals Nothing here, so it is treated as no
                         ' value and hidden in data entry mode.
                         Return Not (Me.CompletedByContactID_Latitude = Nothing)
@@ -242,7 +242,7 @@ Partial Public Class TaskItemViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = XperiosModuleTypes.ViewModeTypeEnum.DataEntry Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.DataEntry Then
                         ' The VB = operator treats a Nothing string as equal to "". Both a missing
                         ' contact and blank tags hide the field in data entry mode.
                         Return Not (Me.CompletedByContactID_Tags = "")
@@ -329,7 +329,7 @@ Partial Public Class TaskItemViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = XperiosModuleTypes.ViewModeTypeEnum.DataEntry Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.DataEntry Then
                         ' An unset anonymised date hides the field in data entry mode. In other
                         ' modes the field shows, and its formatted text is "".
                         Return Me.CompletedByContactID_AnonymisedDate.HasValue
@@ -668,7 +668,7 @@ Partial Public Class TaskItemViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = XperiosModuleTypes.ViewModeTypeEnum.DataEntry Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.DataEntry Then
                         ' A Nothing or "" account number both compare equal to "", so either hides
                         ' the field in data entry mode.
                         Return Not (Me.CompletedByContactID_AccountNo = "")
@@ -708,7 +708,7 @@ Partial Public Class TaskItemViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = XperiosModuleTypes.ViewModeTypeEnum.DataEntry Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.DataEntry Then
                         ' Nothing for an Integer is 0. Customer number 0 is therefore treated as
                         ' empty and hidden in data entry mode.
                         Return Not (Me.CompletedByContactID_CustomerNo = Nothing)
@@ -746,7 +746,7 @@ Partial Public Class TaskItemViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = XperiosModuleTypes.ViewModeTypeEnum.DataEntry Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.DataEntry Then
                         ' An unset school area hides the field in data entry mode, whether the
                         ' area is empty or no contact is loaded.
                         Return Me.CompletedByContactID_SchoolArea.HasValue
@@ -784,7 +784,7 @@ Partial Public Class TaskItemViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = XperiosModuleTypes.ViewModeTypeEnum.DataEntry Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.DataEntry Then
                         ' HasValue is False both for an unset centre area and for a missing
                         ' contact, and either hides the field in data entry mode.
                         Return Me.CompletedByContactID_CentreArea.HasValue
@@ -822,7 +822,7 @@ Partial Public Class TaskItemViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = XperiosModuleTypes.ViewModeTypeEnum.DataEntry Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.DataEntry Then
                         ' The same rule applies to the teacher area. No value means hidden in data
                         ' entry mode and shown in every other mode.
                         Return Me.CompletedByContactID_TeacherArea.HasValue

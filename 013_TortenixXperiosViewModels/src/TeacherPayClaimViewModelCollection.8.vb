@@ -19,9 +19,9 @@ Partial Public Class TeacherPayClaimViewModelCollection
             If Not msg.Success Then Return msg
         Next
 
-        ' This check runs only for items whose ModelRef is Nothing. Any failure returns before
-        ' anything is sent to the server.
-        For Each vm In (From x In VmList Where x.ModelRef Is Nothing)
+        ' This check runs only for items that need an update under ObjectStateAction. Any failure
+        ' returns before anything is sent to the server.
+        For Each vm In (From x In VmList Where x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.IsUpdateRequired(ObjectStateAction))
             msg = Await vm.BeforeUpdateUserCodeAsync()
             If Not msg.Success Then Return msg
         Next

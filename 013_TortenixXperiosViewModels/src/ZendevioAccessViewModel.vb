@@ -757,6 +757,13 @@ Public Class ZendevioAccessViewModel
     End Function
 
 
+    ''' <summary>
+    ''' The record is loaded by its contact card through LoadAsync, so there is nothing to load here.
+    ''' </summary>
+    Public Overrides Async Function InitialiseDataloadAsync() As Task(Of ServerReplyContext)
+        Return New ServerReplyContext
+    End Function
+
 #Region "Nested Enumerations"
 
     ''' <summary>
@@ -769,6 +776,8 @@ Public Class ZendevioAccessViewModel
         ResetPassword = 4
         ChangeSignIn = 5
         DeAssociate = 100
+        ' The contact card's name for the empty record.
+        None = EmptyRecord
     End Enum
 
 

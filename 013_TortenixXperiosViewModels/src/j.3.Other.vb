@@ -147,4 +147,171 @@ Partial Public Class PupilActivityViewModelCollection
     End Function
 
 
+    Public Async Function PublishHireRequestAcceptanceEmailAsync(HireViewModel As HireViewModel) As Task
+        'see if an email address is held and if so
+        Dim Email As String
+        Dim MessageGuid As Guid
+        Dim SalutationUsed As String
+
+        If Not HireViewModel.Debtor Is Nothing Then
+
+            ' When Debtor is set, DebtorViewModel and its lookup must already be loaded,
+            ' because they are read without a check.
+            Email = HireViewModel.DebtorViewModel.LKDebtorViewModel.Email
+            SalutationUsed = HireViewModel.DebtorViewModel.LKDebtorViewModel.FirstName
+
+            If SalutationUsed.Length < 2 Then SalutationUsed = HireViewModel.DebtorViewModel.LKDebtorViewModel.Title & " " & HireViewModel.DebtorViewModel.LKDebtorViewModel.LastName
+
+        End If
+
+
+        ' If Debtor is Nothing, Email is never assigned and compares equal to "", so no email
+        ' is sent.
+        If Not Email = "" Then
+
+            Dim HireSendOfferReplyContext = Await SendOfferEmailAsync(HireViewModel.ServiceType_ServiceTypeLK.EnquiryTelNo, HireViewModel.ServiceType_ServiceTypeLK.FromEmail, "", HireViewModel.ServiceType_ServiceTypeLK.ReplyEmail, Email, SalutationUsed, "", HireViewModel.Narrative, "", "", "", "", 140009, MessageContentTemplateModel.MessageContentTypeEnum.SendOfferEmail, False, HireViewModel.ServiceType, HireViewModel.PupilID, HireViewModel.ActivityID, HireViewModel.ServiceType, Nothing)
+
+        End If
+
+    End Function
+
+    ''' <summary>
+    ''' Sends an assignment notice to the billing contact, only when Debtor is set.
+    ''' </summary>
+    Public Async Function PublishAssignmentEmailAsync(HireViewModel As HireViewModel) As Task
+        'see if an email address is held and if so
+        Dim Email As String
+        Dim MessageGuid As Guid
+        Dim SalutationUsed As String
+
+        If Not HireViewModel.Debtor Is Nothing Then
+
+            Email = HireViewModel.BillingEmail
+            SalutationUsed = HireViewModel.BillingFirstName
+
+            ' The fallback takes the title from the debtor lookup but the surname from the
+            ' billing details.
+            If SalutationUsed.Length < 2 Then SalutationUsed = HireViewModel.DebtorViewModel.LKDebtorViewModel.Title & " " & HireViewModel.BillingLastName
+
+        End If
+
+        ' String.Format turns a Nothing narrative into "", so the email always receives a
+        ' string.
+        Dim Narrative As String = String.Format("{0}", HireViewModel.Narrative)
+
+        If Not Email = "" Then
+
+            Dim HireSendOfferReplyContext = Await SendOfferEmailAsync(HireViewModel.ServiceType_ServiceTypeLK.EnquiryTelNo, HireViewModel.ServiceType_ServiceTypeLK.FromEmail, "", HireViewModel.ServiceType_ServiceTypeLK.ReplyEmail, Email, SalutationUsed, "", Narrative, "", "", "", "", 113003, MessageContentTemplateModel.MessageContentTypeEnum.SendNotificationEmail, False, HireViewModel.Debtor, HireViewModel.PupilID, HireViewModel.ActivityID, HireViewModel.ServiceType, Nothing)
+
+        End If
+
+
+    End Function
+
+    ''' <summary>
+    ''' For each study member, sends an offer and then the web link emails, choosing the debtor
+    ''' first and the booker second as recipient.
+    ''' </summary>
+    Private Async Function PublishStudyMemberOfferEmailAsync(StudyMemberViewModelList As List(Of StudyMemberViewModel)) As Task
+
+        'In this case send a system message instead of an email
+        Dim Subject As String = "Selected for Principal's Late List"
+        Dim Narrative As String = ""
+        Dim HtmlEditFilename As String = "SendSystemMessage_ManualNote.html"
+
+        For Each StudyMemberViewModel In StudyMemberViewModelList
+
+            Dim SalutationUsed As String
+            Dim Email As String
+
+            'See if we have an email address
+            If Not StudyMemberViewModel.DebtorViewModel Is Nothing AndAlso
+            Not StudyMemberViewModel.DebtorID = StudyMemberViewModel.PupilID Then
+
+                SalutationUsed = StudyMemberViewModel.DebtorViewModel.LKDebtorViewModel.FirstName
+                Email = StudyMemberViewModel.DebtorViewModel.LKDebtorViewModel.Email
+
+                If Email = "" Then
+
+                    'just reset it to try and flag this off with the BookerEmail Address
+                    Email = StudyMemberViewModel.BookerViewModel.LKBookerViewModel.Email
+
+                    If Email = "" Then
+
+                        ' With neither a debtor nor a booker address, this member is skipped
+                        ' entirely.
+                        Continue For
+
+                    End If
+
+                    'restore the pupil email address
+                    SalutationUsed = StudyMemberViewModel.BookerViewModel.LKBookerViewModel.FirstName
+
+                    'see if we can use the named Bookers
+                    If SalutationUsed.Length < 2 Then SalutationUsed = StudyMemberViewModel.BookerViewModel.LKBookerViewModel.Title & " " & StudyMemberViewModel.BookerViewModel.LKBookerViewModel.LastName
+
+                End If
+
+            Else
+
+                SalutationUsed = StudyMemberViewModel.BookerViewModel.LKBookerViewModel.FirstName
+                Email = StudyMemberViewModel.BookerViewModel.LKBookerViewModel.Email
+
+                ' A booker with no address means this member is skipped without sending or
+                ' advancing progress.
+                If Email = "" Then Continue For
+
+                'see if we can use the named Bookers
+                If SalutationUsed.Length < 2 Then SalutationUsed = StudyMemberViewModel.BookerViewModel.LKBookerViewModel.Title & " " & StudyMemberViewModel.BookerViewModel.LKBookerViewModel.LastName
+
+            End If
+            Dim StudyMemberSendOfferReplyContext = Await SendOfferEmailAsync(StudyMemberViewModel.ServiceType_ServiceTypeLK.EnquiryTelNo, StudyMemberViewModel.ServiceType_ServiceTypeLK.FromEmail, "", StudyMemberViewModel.ServiceType_ServiceTypeLK.ReplyEmail, Email, SalutationUsed, "", Narrative, "", "", "", "", 621031, MessageContentTemplateModel.MessageContentTypeEnum.SendOfferEmail, False, StudyMemberViewModel.DebtorID, StudyMemberViewModel.PupilID, StudyMemberViewModel.ActivityID, StudyMemberViewModel.DebtorID, Nothing)
+            ' Progress advances once per member that reached sending. Members skipped by
+            ' Continue For never advance it and get no web links.
+            Me.RootViewModel.UpdateProgress += 1
+
+            Dim WebLinkOfferReplyContext As ServerReplyContext
+
+            ' Only Dev and Live assign the reply context. Any other DevFlag leaves it unset
+            ' when IsSuccess is read below, so DevFlag is expected to be one of these two.
+            Select Case BaseModel.DevFlag
+
+                Case BaseModel.DevEnv.Dev
+                    WebLinkOfferReplyContext = Await CreateWebLinkAsync(WebLinkContentIDEnum.DevStudyOfferLink, StudyMemberViewModel.StudyMemberID)
+
+                Case BaseModel.DevEnv.Live
+                    WebLinkOfferReplyContext = Await CreateWebLinkAsync(WebLinkContentIDEnum.ProdStudyOfferLink, StudyMemberViewModel.StudyMemberID)
+
+            End Select
+
+            ' The offer-link email goes only when the link was created. ActivityID must have a
+            ' value, because .Value is read.
+            If WebLinkOfferReplyContext.IsSuccess Then Await StudyMemberSendOfferReplyContext.WebLinkModel.PublishWebLinkRequestOfferEmailAsync(StudyMemberViewModel.DebtorID, StudyMemberViewModel.ActivityID.Value, StudyMemberViewModel.ServiceType, StudyMemberViewModel.ServiceType_ServiceTypeLK.SoftOfferPeriod, WebLinkOfferReplyContext.WebLinkModel, Nothing)
+
+            ' This request email is sent whether or not the web link was created.
+            Await StudyMemberSendOfferReplyContext.WebLinkModel.PublishWebLinkRequestEmailAsync(StudyMemberViewModel.DebtorID, StudyMemberViewModel.ActivityID.Value, StudyMemberViewModel.ServiceType, StudyMemberViewModel.ServiceType_ServiceTypeLK.SoftOfferPeriod, Nothing)
+
+        Next
+
+    End Function
+
+    ''' <summary>
+    ''' An event offer goes only when an address is held, a debtor is set and the delegate is
+    ''' also the booker.
+    ''' </summary>
+    Public Async Function PublishEventOfferEmailAsync(EventDelegateViewModel As EventDelegateViewModel) As Task
+        'see if an email address is held and if so
+        Dim Email As String = EventDelegateViewModel.Email
+        Dim MessageGuid As Guid
+
+        'In this case send EventDelegateViewModel to the correct pupil and EventDelegate and then the debtor depending on their availability
+
+        If Not Email = "" AndAlso Not EventDelegateViewModel.Debtor Is Nothing AndAlso
+            EventDelegateViewModel.Delegate = EventDelegateViewModel.Booker Then
+
+            Dim EventDelegateSendOfferReplyContext = Await SendOfferEmailAsync(EventDelegateViewModel.ServiceType_ServiceTypeLK.EnquiryTelNo, EventDelegateViewModel.ServiceType_ServiceTypeLK.FromEmail, "", EventDelegateViewModel.ServiceType_ServiceTypeLK.ReplyEmail, Email, EventDelegateViewModel.FirstName, "", EventDelegateViewModel.Narrative, "", "", "", "", 100012, MessageContentTemplateModel.MessageContentTypeEnum.SendOfferEmail, False, EventDelegateViewModel.PupilID, EventDelegateViewModel.ServiceType, EventDelegateViewModel.ActivityID, EventDelegateViewModel.Debtor, Nothing)
+
+        End If
+
+    End Function
 End Class

@@ -8,173 +8,125 @@ Partial Public Class PupilActivityViewModelCollection
     Implements IActivityClientViewModel
     Implements IExcelViewModel
 
+    ''' <summary>
+    ''' Asks the debtor to accept the hire, only when Debtor is set.
+    ''' </summary>
     Public Async Function PublishHireRequestAcceptanceEmailAsync(HireViewModel As HireViewModel) As Task
-        'see if an email address is held and if so
-        Dim Email As String
-        Dim MessageGuid As Guid
-        Dim SalutationUsed As String
 
-        If Not HireViewModel.Debtor Is Nothing Then
+        If HireViewModel.Debtor Is Nothing Then Exit Function
 
-            ' When Debtor is set, DebtorViewModel and its lookup must already be loaded,
-            ' because they are read without a check.
-            Email = HireViewModel.DebtorViewModel.LKDebtorViewModel.Email
-            SalutationUsed = HireViewModel.DebtorViewModel.LKDebtorViewModel.FirstName
-
-            If SalutationUsed.Length < 2 Then SalutationUsed = HireViewModel.DebtorViewModel.LKDebtorViewModel.Title & " " & HireViewModel.DebtorViewModel.LKDebtorViewModel.LastName
-
-        End If
-
-
-        ' If Debtor is Nothing, Email is never assigned and compares equal to "", so no email
-        ' is sent.
-        If Not Email = "" Then
-
-            Dim HireSendOfferReplyContext = Await SendOfferEmailAsync(HireViewModel.ServiceType_ServiceTypeLK.EnquiryTelNo, HireViewModel.ServiceType_ServiceTypeLK.FromEmail, "", HireViewModel.ServiceType_ServiceTypeLK.ReplyEmail, Email, SalutationUsed, "", HireViewModel.Narrative, "", "", "", "", 140009, MessageContentTemplateModel.MessageContentTypeEnum.SendOfferEmail, False, HireViewModel.ServiceType, HireViewModel.PupilID, HireViewModel.ActivityID, HireViewModel.ServiceType, Nothing)
-
-        End If
+        Await SendPupilActivityEmailAsync(HireViewModel, True, "Hire Request Acceptance for " & HireViewModel.Narrative, MessageContentTemplateModel.MessageContentTypeEnum.HireRequestAcceptance, CommunicationInfoModel.CommunicationLinkTypeEnum.HireRequestAcceptance, String.Format("{0:dd-MMM-yy}", DateTime.Now.AddDays(5)))
 
     End Function
 
     ''' <summary>
-    ''' Sends an assignment notice to the billing contact, only when Debtor is set.
+    ''' Sends an assignment notice to the debtor, only when Debtor is set.
     ''' </summary>
     Public Async Function PublishAssignmentEmailAsync(HireViewModel As HireViewModel) As Task
-        'see if an email address is held and if so
-        Dim Email As String
-        Dim MessageGuid As Guid
-        Dim SalutationUsed As String
 
-        If Not HireViewModel.Debtor Is Nothing Then
+        If HireViewModel.Debtor Is Nothing Then Exit Function
 
-            Email = HireViewModel.BillingEmail
-            SalutationUsed = HireViewModel.BillingFirstName
-
-            ' The fallback takes the title from the debtor lookup but the surname from the
-            ' billing details.
-            If SalutationUsed.Length < 2 Then SalutationUsed = HireViewModel.DebtorViewModel.LKDebtorViewModel.Title & " " & HireViewModel.BillingLastName
-
-        End If
-
-        ' String.Format turns a Nothing narrative into "", so the email always receives a
-        ' string.
-        Dim Narrative As String = String.Format("{0}", HireViewModel.Narrative)
-
-        If Not Email = "" Then
-
-            Dim HireSendOfferReplyContext = Await SendOfferEmailAsync(HireViewModel.ServiceType_ServiceTypeLK.EnquiryTelNo, HireViewModel.ServiceType_ServiceTypeLK.FromEmail, "", HireViewModel.ServiceType_ServiceTypeLK.ReplyEmail, Email, SalutationUsed, "", Narrative, "", "", "", "", 113003, MessageContentTemplateModel.MessageContentTypeEnum.SendNotificationEmail, False, HireViewModel.Debtor, HireViewModel.PupilID, HireViewModel.ActivityID, HireViewModel.ServiceType, Nothing)
-
-        End If
-
+        Await SendPupilActivityEmailAsync(HireViewModel, True, "Hire Assignment for " & HireViewModel.Narrative, MessageContentTemplateModel.MessageContentTypeEnum.HireAssignment, CommunicationInfoModel.CommunicationLinkTypeEnum.HireAssignment, Nothing)
 
     End Function
 
     ''' <summary>
-    ''' For each study member, sends an offer and then the web link emails, choosing the debtor
-    ''' first and the booker second as recipient.
+    ''' For each study member, sends an offer to the debtor when the debtor is not the pupil,
+    ''' else (or when the debtor holds no address) to the booker. Progress advances once per
+    ''' member whose offer was sent.
     ''' </summary>
     Private Async Function PublishStudyMemberOfferEmailAsync(StudyMemberViewModelList As List(Of StudyMemberViewModel)) As Task
 
-        'In this case send a system message instead of an email
-        Dim Subject As String = "Selected for Principal's Late List"
-        Dim Narrative As String = ""
-        Dim HtmlEditFilename As String = "SendSystemMessage_ManualNote.html"
+        Dim CloseDate As String = String.Format("{0:dd-MMM-yy}", DateTime.Now.AddDays(5))
 
         For Each StudyMemberViewModel In StudyMemberViewModelList
 
-            Dim SalutationUsed As String
-            Dim Email As String
+            Dim Subject As String = "Study Offer for " & StudyMemberViewModel.Narrative
+            Dim Sent As Boolean = False
 
-            'See if we have an email address
-            If Not StudyMemberViewModel.DebtorViewModel Is Nothing AndAlso
-            Not StudyMemberViewModel.DebtorID = StudyMemberViewModel.PupilID Then
-
-                SalutationUsed = StudyMemberViewModel.DebtorViewModel.LKDebtorViewModel.FirstName
-                Email = StudyMemberViewModel.DebtorViewModel.LKDebtorViewModel.Email
-
-                If Email = "" Then
-
-                    'just reset it to try and flag this off with the BookerEmail Address
-                    Email = StudyMemberViewModel.BookerViewModel.LKBookerViewModel.Email
-
-                    If Email = "" Then
-
-                        ' With neither a debtor nor a booker address, this member is skipped
-                        ' entirely.
-                        Continue For
-
-                    End If
-
-                    'restore the pupil email address
-                    SalutationUsed = StudyMemberViewModel.BookerViewModel.LKBookerViewModel.FirstName
-
-                    'see if we can use the named Bookers
-                    If SalutationUsed.Length < 2 Then SalutationUsed = StudyMemberViewModel.BookerViewModel.LKBookerViewModel.Title & " " & StudyMemberViewModel.BookerViewModel.LKBookerViewModel.LastName
-
-                End If
-
-            Else
-
-                SalutationUsed = StudyMemberViewModel.BookerViewModel.LKBookerViewModel.FirstName
-                Email = StudyMemberViewModel.BookerViewModel.LKBookerViewModel.Email
-
-                ' A booker with no address means this member is skipped without sending or
-                ' advancing progress.
-                If Email = "" Then Continue For
-
-                'see if we can use the named Bookers
-                If SalutationUsed.Length < 2 Then SalutationUsed = StudyMemberViewModel.BookerViewModel.LKBookerViewModel.Title & " " & StudyMemberViewModel.BookerViewModel.LKBookerViewModel.LastName
-
+            If StudyMemberViewModel.Debtor.HasValue AndAlso StudyMemberViewModel.Debtor <> StudyMemberViewModel.PupilID Then
+                Sent = Await SendPupilActivityEmailAsync(StudyMemberViewModel, True, Subject, MessageContentTemplateModel.MessageContentTypeEnum.StudyOffer, CommunicationInfoModel.CommunicationLinkTypeEnum.StudyMemberInvite, CloseDate)
             End If
-            Dim StudyMemberSendOfferReplyContext = Await SendOfferEmailAsync(StudyMemberViewModel.ServiceType_ServiceTypeLK.EnquiryTelNo, StudyMemberViewModel.ServiceType_ServiceTypeLK.FromEmail, "", StudyMemberViewModel.ServiceType_ServiceTypeLK.ReplyEmail, Email, SalutationUsed, "", Narrative, "", "", "", "", 621031, MessageContentTemplateModel.MessageContentTypeEnum.SendOfferEmail, False, StudyMemberViewModel.DebtorID, StudyMemberViewModel.PupilID, StudyMemberViewModel.ActivityID, StudyMemberViewModel.DebtorID, Nothing)
-            ' Progress advances once per member that reached sending. Members skipped by
-            ' Continue For never advance it and get no web links.
-            Me.RootViewModel.UpdateProgress += 1
 
-            Dim WebLinkOfferReplyContext As ServerReplyContext
+            If Not Sent AndAlso StudyMemberViewModel.Booker.HasValue Then
+                Sent = Await SendPupilActivityEmailAsync(StudyMemberViewModel, False, Subject, MessageContentTemplateModel.MessageContentTypeEnum.StudyOffer, CommunicationInfoModel.CommunicationLinkTypeEnum.StudyMemberInvite, CloseDate)
+            End If
 
-            ' Only Dev and Live assign the reply context. Any other DevFlag leaves it unset
-            ' when IsSuccess is read below, so DevFlag is expected to be one of these two.
-            Select Case BaseModel.DevFlag
-
-                Case BaseModel.DevEnv.Dev
-                    WebLinkOfferReplyContext = Await CreateWebLinkAsync(WebLinkContentIDEnum.DevStudyOfferLink, StudyMemberViewModel.StudyMemberID)
-
-                Case BaseModel.DevEnv.Live
-                    WebLinkOfferReplyContext = Await CreateWebLinkAsync(WebLinkContentIDEnum.ProdStudyOfferLink, StudyMemberViewModel.StudyMemberID)
-
-            End Select
-
-            ' The offer-link email goes only when the link was created. ActivityID must have a
-            ' value, because .Value is read.
-            If WebLinkOfferReplyContext.IsSuccess Then Await StudyMemberSendOfferReplyContext.WebLinkModel.PublishWebLinkRequestOfferEmailAsync(StudyMemberViewModel.DebtorID, StudyMemberViewModel.ActivityID.Value, StudyMemberViewModel.ServiceType, StudyMemberViewModel.ServiceType_ServiceTypeLK.SoftOfferPeriod, WebLinkOfferReplyContext.WebLinkModel, Nothing)
-
-            ' This request email is sent whether or not the web link was created.
-            Await StudyMemberSendOfferReplyContext.WebLinkModel.PublishWebLinkRequestEmailAsync(StudyMemberViewModel.DebtorID, StudyMemberViewModel.ActivityID.Value, StudyMemberViewModel.ServiceType, StudyMemberViewModel.ServiceType_ServiceTypeLK.SoftOfferPeriod, Nothing)
+            If Sent Then Me.RootViewModel.UpdateProgress += 1
 
         Next
 
     End Function
 
     ''' <summary>
-    ''' An event offer goes only when an address is held, a debtor is set and the delegate is
-    ''' also the booker.
+    ''' An event offer goes only when a debtor is set: to the booker, or to the debtor when there
+    ''' is no booker.
     ''' </summary>
     Public Async Function PublishEventOfferEmailAsync(EventDelegateViewModel As EventDelegateViewModel) As Task
-        'see if an email address is held and if so
-        Dim Email As String = EventDelegateViewModel.Email
-        Dim MessageGuid As Guid
 
-        'In this case send EventDelegateViewModel to the correct pupil and EventDelegate and then the debtor depending on their availability
+        If EventDelegateViewModel.Debtor Is Nothing Then Exit Function
 
-        If Not Email = "" AndAlso Not EventDelegateViewModel.Debtor Is Nothing AndAlso
-            EventDelegateViewModel.Delegate = EventDelegateViewModel.Booker Then
+        Await SendPupilActivityEmailAsync(EventDelegateViewModel, Not EventDelegateViewModel.Booker.HasValue, "Event Offer for " & EventDelegateViewModel.Narrative, MessageContentTemplateModel.MessageContentTypeEnum.EventOffer, CommunicationInfoModel.CommunicationLinkTypeEnum.EventOffer, String.Format("{0:dd-MMM-yy}", DateTime.Now.AddDays(5)))
 
-            Dim EventDelegateSendOfferReplyContext = Await SendOfferEmailAsync(EventDelegateViewModel.ServiceType_ServiceTypeLK.EnquiryTelNo, EventDelegateViewModel.ServiceType_ServiceTypeLK.FromEmail, "", EventDelegateViewModel.ServiceType_ServiceTypeLK.ReplyEmail, Email, EventDelegateViewModel.FirstName, "", EventDelegateViewModel.Narrative, "", "", "", "", 100012, MessageContentTemplateModel.MessageContentTypeEnum.SendOfferEmail, False, EventDelegateViewModel.PupilID, EventDelegateViewModel.ServiceType, EventDelegateViewModel.ActivityID, EventDelegateViewModel.Debtor, Nothing)
+    End Function
+
+    ''' <summary>
+    ''' Records an email to the debtor (ToDebtor) or the booker of a pupil activity as a contact
+    ''' activity, with the values in the order PublishWithdrawalRejectedEmailAsync uses:
+    ''' salutation, on-behalf text, narrative, close date (left out when Nothing), portal link,
+    ''' business name, reply address, telephone. Returns False when the recipient holds no address.
+    ''' </summary>
+    Private Async Function SendPupilActivityEmailAsync(PupilActivityViewModel As IPupilActivityViewModel, ToDebtor As Boolean, Subject As String, MessageContentType As MessageContentTemplateModel.MessageContentTypeEnum, LinkType As CommunicationInfoModel.CommunicationLinkTypeEnum, CloseDate As String) As Task(Of Boolean)
+
+        Dim RecipientID As Guid
+        Dim Email As String
+        Dim SalutationUsed As String
+        Dim On_Behalf_Of As String = ""
+
+        Dim EnquiryTelNo As String = If(PupilActivityViewModel.LKServiceTypeViewModel.EnquiryTelNo = "", XperiosViewModel.CurrentConfiguration.EnquiryTelNo, PupilActivityViewModel.LKServiceTypeViewModel.EnquiryTelNo)
+        Dim FromEmail As String = If(PupilActivityViewModel.LKServiceTypeViewModel.FromEmail = "", If(XperiosViewModel.CurrentConfiguration.FromEmail = "", CType(XperiosViewModel.CurrentUserModel, ContactBaseModel).ContactModel.Email, XperiosViewModel.CurrentConfiguration.FromEmail), PupilActivityViewModel.LKServiceTypeViewModel.FromEmail)
+        Dim ReplyEmail As String = If(PupilActivityViewModel.LKServiceTypeViewModel.ReplyEmail = "", XperiosViewModel.CurrentConfiguration.ReplyEmail, PupilActivityViewModel.LKServiceTypeViewModel.ReplyEmail)
+
+        If ToDebtor Then
+
+            RecipientID = PupilActivityViewModel.Debtor.Value
+
+            Await PupilActivityViewModel.LoadLookupDebtorAsync
+
+            Email = PupilActivityViewModel.DebtorViewModel.LKDebtorViewModel.Email
+            SalutationUsed = PupilActivityViewModel.DebtorViewModel.LKDebtorViewModel.FirstName
+
+            If SalutationUsed.Length < 2 Then SalutationUsed = PupilActivityViewModel.DebtorViewModel.LKDebtorViewModel.Title & " " & PupilActivityViewModel.DebtorViewModel.LKDebtorViewModel.LastName
+
+        Else
+
+            RecipientID = PupilActivityViewModel.Booker.Value
+
+            Await PupilActivityViewModel.LoadLookupBookerAsync
+
+            Email = PupilActivityViewModel.BookerViewModel.LKBookerViewModel.Email
+            SalutationUsed = PupilActivityViewModel.BookerViewModel.LKBookerViewModel.FirstName
+
+            If SalutationUsed.Length < 2 Then SalutationUsed = PupilActivityViewModel.BookerViewModel.LKBookerViewModel.Title & " " & PupilActivityViewModel.BookerViewModel.LKBookerViewModel.LastName
 
         End If
 
+        If Email = "" Then Return False
+
+        If RecipientID <> PupilActivityViewModel.PupilID Then On_Behalf_Of = "on behalf of " & PupilActivityViewModel.FirstName & " "
+
+        Dim PortalLink As String = WebPortal.WebPortalAddress(ProxyHelper.LiveOrTest, XperiosViewModel.CurrentCustomerModel.CustomerPrefix)
+
+        Dim By As String = If(CloseDate Is Nothing,
+            String.Format("{0}|{1}|{2}|{3}|{4}|{5}|{6}", SalutationUsed, On_Behalf_Of, PupilActivityViewModel.Narrative, PortalLink, XperiosViewModel.CurrentConfiguration.BusinessName, ReplyEmail, EnquiryTelNo),
+            String.Format("{0}|{1}|{2}|{3}|{4}|{5}|{6}|{7}", SalutationUsed, On_Behalf_Of, PupilActivityViewModel.Narrative, CloseDate, PortalLink, XperiosViewModel.CurrentConfiguration.BusinessName, ReplyEmail, EnquiryTelNo))
+
+        Await ContactActivityViewModelCollection.AddContactActivityViewModelAsync(XperiosViewModel.CurrentUserModel.UserID, FromEmail, Email, Subject, MessageContentType, PupilActivityViewModel.PupilID.Value, RecipientID, PupilActivityViewModel.ServiceType, By, LinkType, PupilActivityViewModel.ActivityID, Nothing, Nothing)
+
+        Return True
+
     End Function
+
 
     ''' <summary>
     ''' Builds and records a withdrawal-rejected email for the booker, or for the debtor when

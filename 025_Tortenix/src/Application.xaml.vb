@@ -77,6 +77,8 @@ Partial Public Class Application
         Dim webClient As HttpClient = New HttpClient(httpClientHandler) With {
           .Timeout = TimeSpan.FromMinutes(1)
       }
+        ' A client that already has an address keeps it, so the setting points every proxy at that server.
+        If Not String.IsNullOrEmpty(Bootstrapper.PlatformHelper.TortenixConfigViewModel.DataServerAddress) Then webClient.BaseAddress = New Uri(Bootstrapper.PlatformHelper.TortenixConfigViewModel.DataServerAddress)
 
         ' Each call signs in again and overwrites the Authorization header on this one shared
         ' client.

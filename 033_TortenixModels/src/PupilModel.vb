@@ -174,6 +174,21 @@ Public Class PupilModel
         Return Xperios.Models.PupilModel.SchoolYearDsc(Xperios.Models.ConfigurationModel.EducationSystemEnum.English, StartSchoolYearMonth, StartSchoolYearMonth, 5, DOB, SchoolYearOffset)
     End Function
 
+    ''' <summary>
+    ''' The school year the date of birth alone gives (offset 0), on the same English terms as SchoolYear.
+    ''' </summary>
+    Public Shared Function SchoolYearFromAge(StartSchoolYearMonth As Byte, DOB As Date) As Integer
+        Return Xperios.Models.PupilModel.SchoolYearFromAge(StartSchoolYearMonth, StartSchoolYearMonth, 5, DOB)
+    End Function
+
+    ''' <summary>
+    ''' The school years offered for choice, keyed as SchoolYear counts them, with the 32767
+    ''' "Not currently at School" entry V5's pupil card stores unchanged.
+    ''' </summary>
+    Public Shared Function GetSchoolYears(CultureCode As String) As Dictionary(Of Integer, String)
+        Return Xperios.Models.PupilModel.GetSchoolYears(Xperios.Models.ConfigurationModel.EducationSystemEnum.English, True)
+    End Function
+
 #End Region
 
 End Class

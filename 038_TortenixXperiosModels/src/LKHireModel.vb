@@ -150,4 +150,22 @@ Public Class LKHireModel
 
     <DataMember()>
     Public Property DepositHeld As Decimal
+
+    ''' <summary>
+    ''' The hire's remission, subsidy, sibling discount and delivery amounts, as HireModel holds them.
+    ''' </summary>
+    <DataMember()>
+    Public Property RemissionAmt As Decimal
+    <DataMember()>
+    Public Property SubsidyAmt As Decimal
+    <DataMember()>
+    Public Property SiblingDiscountType As String
+    <DataMember()>
+    Public Property SiblingDiscountValue As Single
+    <DataMember()>
+    Public Property SiblingDiscount As Decimal
+    <DataMember()>
+    Public Property DeliveryAmt As Decimal
+    <DataMember()>
+    Public Property DeliveryVATValue As Decimal
 End Class

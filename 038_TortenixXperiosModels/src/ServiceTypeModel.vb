@@ -223,6 +223,15 @@ Public Class ServiceTypeModel
         Resource = ResourceHireServiceTypeCategory
         Study = StudyServiceTypeCategory
         StudyMember = StudyServiceTypeCategory
+        ' The business manager screens' names.
+        BusMan = GroupServiceTypeCategory
+        BusManGroup = GroupServiceTypeCategory
+        BusManHire = ResourceHireServiceTypeCategory
+        gTypeSet_Hire = ResourceHireServiceTypeCategory
+        gTypeSet_Bursary = ResourceHireServiceTypeCategory
+        ResourcesRequired = ResourceHireServiceTypeCategory
+        ActivitiesToAssign = ResourceHireServiceTypeCategory
+        Tuition = TuitionApplicantServiceTypeCategory
     End Enum
 
     ''' <summary>

@@ -51,6 +51,26 @@ Partial Public Class DiaryProxy
 
     End Function
 
+    Public Async Function ProcessMakeUpSessionAsync(TeacherDiary As Guid) As Task(Of ServerModelListReplyContext(Of Diary_ProcessMakeUpSessionModel))
+
+        ' Create the function parameters.
+        Dim ps As String = String.Format("TeacherDiary={0}", TeacherDiary)
+
+        ' Make the server call and return the results.
+        Return Await Me.GetModelListAsync(Of Diary_ProcessMakeUpSessionModel)("Diary/ProcessMakeUpSession", ps).ConfigureAwait(False)
+
+    End Function
+
+    Public Async Function SelectDiaryByTeacherActivityPlanYearAcademicTermAsync(ActivityPlanYear As Guid, TeacherID As Guid, AcademicYearTerm As Guid) As Task(Of ServerModelListReplyContext(Of Diary_SelectDiaryByTeacherActivityPlanYearAcademicTermModel))
+
+        ' Create the function parameters.
+        Dim ps As String = String.Format("ActivityPlanYear={0}&TeacherID={1}&AcademicYearTerm={2}", ActivityPlanYear, TeacherID, AcademicYearTerm)
+
+        ' Make the server call and return the results.
+        Return Await Me.GetModelListAsync(Of Diary_SelectDiaryByTeacherActivityPlanYearAcademicTermModel)("Diary/SelectDiaryByTeacherActivityPlanYearAcademicTerm", ps).ConfigureAwait(False)
+
+    End Function
+
     ''' <summary>
     ''' Returns the assessment summary list for one pupil.
     ''' </summary>

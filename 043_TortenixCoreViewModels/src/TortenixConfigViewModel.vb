@@ -9,5 +9,7 @@ Public Class TortenixConfigViewModel
     Public Property ProxyPort As Integer
     Public Property ProxyUsername As String
     Public Property ProxyPassword As String
+    ' The data server's base address; empty keeps the one the proxies choose.
+    Public Property DataServerAddress As String
 
 End Class

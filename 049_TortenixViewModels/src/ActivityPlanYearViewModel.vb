@@ -2293,8 +2293,8 @@ Partial Public Class ActivityPlanYearViewModel
         ' Every run starts a new diary collection, replacing the one loaded by LoadDiary.
         DiaryViewModelCollection = New DiaryViewModelCollection
 
-        Dim UnAvailableTimes As New Dictionary(Of Guid, List(Of UnAvailableTime))
-        Dim selectedtimes As New List(Of UnAvailableTime)
+        Dim UnAvailableTimes As New Dictionary(Of Guid, List(Of PupilActivityWB.UnAvailable))
+        Dim selectedtimes As New List(Of PupilActivityWB.UnAvailable)
         Dim SessionList As New List(Of Integer)
         ' Seven entries are passed, all False.
         Dim DayList As Boolean() = {False, False, False, False, False, False, False}
@@ -2310,7 +2310,7 @@ Partial Public Class ActivityPlanYearViewModel
         'Get a list of all unavailable Times
         'Check if a TeacherId is selected
         If TeacherID.HasValue AndAlso TeacherID <> Guid.Empty Then
-            UnAvailableTimes.Add(TeacherID.Value, New List(Of UnAvailableTime))
+            UnAvailableTimes.Add(TeacherID.Value, New List(Of PupilActivityWB.UnAvailable))
         End If
         Dim sc As New Schedule
         ' The academic year, terms and venue all come from the owning plan's collection, so

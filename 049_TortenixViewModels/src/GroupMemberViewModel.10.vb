@@ -215,7 +215,13 @@ Partial Public Class GroupMemberViewModel
                     ' caller gets whatever is cached now: Nothing on the first read, or the
                     ' previous debtor's record after Debtor has changed. Every read that still
                     ' finds no matching record starts another background call.
-                    System.Threading.Tasks.Task.Run(Function() Debtor_DebtorGet)
+                    System.Threading.Tasks.Task.Run(Async Function()
+                                                        Dim reply = Await New Tortenix.DataProxy.DebtorProxy().DebtorLookupItemAsync(Debtor.Value, False)
+                                                        If reply.Success Then
+                                                            m_Debtor_DebtorLK = New LKDebtorViewModel With {.LKDebtorModel = reply.Model}
+                                                            RaisePropertyChanged("Debtor_DebtorLK")
+                                                        End If
+                                                    End Function)
                 End If
             End If
             Return m_Debtor_DebtorLK

@@ -104,12 +104,12 @@ Partial Public Class GroupMemberViewModel
 
 
     ''' <summary>
-    ''' Loads the requested list lookup on demand. Only ContactTagLookup is handled, and other
+    ''' Loads the requested list lookup on demand. Only ContactTag is handled, and other
     ''' values do nothing.
     ''' </summary>
-    Public Async Function LoadListLookups(ListLookup As VMGroupMemberListLookupEnum) As Task
+    Public Async Function LoadListLookups(ListLookup As GroupMemberViewModelCollection.VMGroupMemberListLookupEnum) As Task
         Select Case ListLookup
-            Case VMGroupMemberListLookupEnum.ContactTagLookup
+            Case GroupMemberViewModelCollection.VMGroupMemberListLookupEnum.ContactTag
                 ' Only Nothing means "not loaded". A failed load leaves it Nothing, so the next
                 ' call tries again.
                 If Me.ContactTagLK Is Nothing Then

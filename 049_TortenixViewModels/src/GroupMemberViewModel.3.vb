@@ -320,7 +320,7 @@ Partial Public Class GroupMemberViewModel
   Private m_MembershipIsExpanded As Boolean = True
 
   Private Sub ViewModelInitialisation()
-    Me.SelectedTabIndex = TortenixModelEnums.GroupMemberDetailTabs.General
+    Me.SelectedTabIndex = 0
     Me.ItemTypeDsc = "GroupMembers"
     ' The menu toolbar is not built in design mode.
     If Not Bootstrapper.isDesignMode Then

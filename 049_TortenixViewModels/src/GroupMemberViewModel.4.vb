@@ -852,7 +852,7 @@ Partial Public Class GroupMemberViewModel
                     ' The task is not awaited. The getter returns before the load completes,
                     ' and anything the load throws stays inside the task instead of reaching
                     ' the caller.
-                    Task.Run(Function() Me.PupilID_LoadAsync)
+                    Task.Run(Function() Me.EnsurePupilID_PupilLKLoaded())
                 End If
             End If
             Return m_PupilID_PupilLK

@@ -955,7 +955,8 @@ Partial Public Class GroupMemberViewModel
                                  ' keeps Booker and the modified flags in step. When the
                                  ' loaded ID already equals Booker, the setter changes only
                                  ' the cache.
-                                 Me.Booker_BookerLK = Await LKBookerViewModel.GetAsync(Me.Booker)
+                                 Dim reply = Await New Tortenix.DataProxy.BookerProxy().BookerLookupItemAsync(Me.Booker.Value, False)
+                                 If reply.Success Then Me.Booker_BookerLK = New LKBookerViewModel With {.LKBookerModel = reply.Model}
                                  ' Bindings first read the possibly empty result. This
                                  ' notification makes them read the property again once the
                                  ' entry is cached.

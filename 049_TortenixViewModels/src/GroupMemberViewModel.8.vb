@@ -23,7 +23,11 @@ Partial Public Class GroupMemberViewModel
         ' Runs on the thread pool so the getter, which cannot be Async, returns at once. The
         ' task is not awaited, so its outcome is not observed here.
         Task.Run(Async Function()
-                   Await AuditionApplicant_AuditionApplicantLK_Load()
+                   Dim reply = Await New Tortenix.DataProxy.AuditionApplicantProxy().AuditionApplicantLookupItemAsync(Me.AuditionApplicant.Value, False)
+                   If reply.Success Then
+                     m_AuditionApplicant_AuditionApplicantLK = New LKAuditionApplicantViewModel With {.LKAuditionApplicantModel = reply.Model}
+                     RaisePropertyChanged("AuditionApplicant_AuditionApplicantLK")
+                   End If
                  End Function)
       End If
 

@@ -398,7 +398,7 @@ Public Class GroupWB
                     'we need to check if this is an addditional invoice for an existing Parent. We need to check this based on ParentFirstName, PostCode , Phone no or email
                     Dim ContactProxy As New DataProxy.ContactProxy
                     Dim Result As ServerObjectListReplyContext(Of Guid)
-                    Result = Await ContactProxy.SelectLookupMatchingIndividualAsync(ParentTitle, ParentFirstName, ParentLastName, ContactType.Parent, AddressLine1, PrivateEmail, LandLine, Mobile)
+                    Result = Await ContactProxy.SelectLookupMatchingIndividualAsync(ParentTitle, ParentFirstName, ParentLastName, 258, AddressLine1, PrivateEmail, LandLine, Mobile)
                     If Not Result.Success Then
                         ErrorAction("Cross Ref failed " + Result.ErrorContext.Message)
                         Return False

@@ -122,6 +122,15 @@ Public Class LKAcademicYearViewModelCollection
     End Function
 
 
+    ''' <summary>
+    ''' Whether the date falls in this academic year, the years being numbered as
+    ''' CoreFunctions.AcademicYearNo numbers them from the configuration's start month.
+    ''' </summary>
+    Public Function IsAcademicYearForDate(Value As Date) As Boolean
+        Dim StartMonth As Integer = If(EnsembleViewModel.CurrentConfiguration Is Nothing, 1, CInt(EnsembleViewModel.CurrentConfiguration.StartAcademicYearMonth))
+        Return CoreFunctions.AcademicYearNo(Value, StartMonth) = AcademicYearNo
+    End Function
+
 End Class
 
 

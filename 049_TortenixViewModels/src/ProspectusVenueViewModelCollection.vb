@@ -259,14 +259,14 @@ Public Class ProspectusVenueViewModelCollection
         ' The steps run in order: sync, then delete, then full update. The first failure returns
         ' at once, and steps already sent are not undone.
         If syncProspectusVenueModels.Count > 0 Then
-            ServerReply = Await proxy.UpdateProspectusVenueListToSyncAsync(LastUpdated:=True,
-                                                             ProspectusVenueList:=syncProspectusVenueModels)
+            ServerReply = Await proxy.UpdateProspectusVenueListToSyncAsync(RecordInSync:=True,
+                                                             syncProspectusVenueModels:=syncProspectusVenueModels)
             If ServerReply.Success = False Then Return ServerReply
         End If
 
         If DeleteProspectusVenueIDs.Count > 0 Then
-            ServerReply = Await proxy.DeleteProspectusVenueListToSyncAsync(LastUpdated:=True,
-                                                                            ProspectusVenueIDList:=DeleteProspectusVenueIDs)
+            ServerReply = Await proxy.DeleteProspectusVenueListToSyncAsync(RecordInSync:=True,
+                                                                            syncProspectusVenueGuids:=DeleteProspectusVenueIDs)
 
             If ServerReply.Success = False Then Return ServerReply
         End If
@@ -277,7 +277,7 @@ Public Class ProspectusVenueViewModelCollection
                                                     Select(Function(ProspectusVenueViewModel) ProspectusVenueViewModel.ItemModel).ToList
 
         If ProspectusVenueModelList.Count > 0 Then
-            ServerReply = Await proxy.UpdateProspectusVenueListAsync(ProspectusVenueList:=ProspectusVenueModelList)
+            ServerReply = Await proxy.UpdateProspectusVenueListAsync(ProspectusVenueModels:=ProspectusVenueModelList)
 
             ' Lookup refresh failures below are ignored. The returned reply reflects only the full
             ' update.
@@ -286,7 +286,7 @@ Public Class ProspectusVenueViewModelCollection
                 For Each ProspectusVenueViewModel In vmList.Where(Function(x) x.ItemModelBase IsNot Nothing AndAlso
                                                                                x.ItemModelBase.WasAddedOrModified)
 
-                    Dim ServerLKReply = Await proxy.ProspectusVenueLookupItemAsync(ProspectusVenue:=ProspectusVenueViewModel.ProspectusVenue)
+                    Dim ServerLKReply = Await proxy.ProspectusVenueLookupItemAsync(ID:=ProspectusVenueViewModel.ProspectusVenue)
                     If ServerLKReply.Success Then
                         If ProspectusVenueViewModel.LKProspectusVenueViewModel IsNot Nothing Then ProspectusVenueViewModel.LKProspectusVenueViewModel.LKProspectusVenueModel = ServerLKReply.Model
                     End If

@@ -65,7 +65,7 @@ Partial Public Class PupilExamViewModel
             ' With no linked record the assignment is dropped silently. A later read still returns
             ' Nothing, not the value that was set.
             If PupilID_PupilLK IsNot Nothing Then
-                PupilID_PupilLK.MedicalNotes = value
+                PupilID_PupilLK.LKPupilModel.MedicalNotes = value
             End If
         End Set
     End Property
@@ -123,7 +123,7 @@ Partial Public Class PupilExamViewModel
         End Get
         Set(ByVal value As String)
             If PupilID_PupilLK IsNot Nothing Then
-                PupilID_PupilLK.MedicalInformationXML = value
+                PupilID_PupilLK.LKPupilModel.MedicalInformationXML = value
             End If
         End Set
     End Property
@@ -190,7 +190,7 @@ Partial Public Class PupilExamViewModel
         End Get
         Set(ByVal value As String)
             If PupilID_PupilLK IsNot Nothing Then
-                PupilID_PupilLK.UPID = value
+                PupilID_PupilLK.LKPupilModel.UPID = value
             End If
         End Set
     End Property
@@ -240,7 +240,7 @@ Partial Public Class PupilExamViewModel
         Set(ByVal value As Boolean)
             ' As with the string fields, a value set while no record is linked is discarded.
             If PupilID_PupilLK IsNot Nothing Then
-                PupilID_PupilLK.FreeSchoolMeals = value
+                PupilID_PupilLK.LKPupilModel.FreeSchoolMeals = value
             End If
         End Set
     End Property
@@ -288,7 +288,7 @@ Partial Public Class PupilExamViewModel
         End Get
         Set(ByVal value As String)
             If PupilID_PupilLK IsNot Nothing Then
-                PupilID_PupilLK.SEN = value
+                PupilID_PupilLK.LKPupilModel.SEN = value
             End If
         End Set
     End Property
@@ -336,7 +336,7 @@ Partial Public Class PupilExamViewModel
         End Get
         Set(ByVal value As Boolean)
             If PupilID_PupilLK IsNot Nothing Then
-                PupilID_PupilLK.LookedAfterChild = value
+                PupilID_PupilLK.LKPupilModel.LookedAfterChild = value
             End If
         End Set
     End Property
@@ -383,7 +383,7 @@ Partial Public Class PupilExamViewModel
         End Get
         Set(ByVal value As Boolean)
             If PupilID_PupilLK IsNot Nothing Then
-                PupilID_PupilLK.Adult = value
+                PupilID_PupilLK.LKPupilModel.Adult = value
             End If
         End Set
     End Property
@@ -430,7 +430,7 @@ Partial Public Class PupilExamViewModel
         End Get
         Set(ByVal value As String)
             If PupilID_PupilLK IsNot Nothing Then
-                PupilID_PupilLK.DisabilityNote = value
+                PupilID_PupilLK.LKPupilModel.DisabilityNote = value
             End If
         End Set
     End Property
@@ -482,7 +482,7 @@ Partial Public Class PupilExamViewModel
         End Get
         Set(ByVal value As Guid?)
             If PupilID_PupilLK IsNot Nothing Then
-                PupilID_PupilLK.Disability1 = value
+                PupilID_PupilLK.LKPupilModel.Disability1 = value
             End If
         End Set
     End Property
@@ -532,7 +532,7 @@ Partial Public Class PupilExamViewModel
         End Get
         Set(ByVal value As Guid?)
             If PupilID_PupilLK IsNot Nothing Then
-                PupilID_PupilLK.Disability2 = value
+                PupilID_PupilLK.LKPupilModel.Disability2 = value
             End If
         End Set
     End Property
@@ -576,7 +576,7 @@ Partial Public Class PupilExamViewModel
         End Get
         Set(ByVal value As Guid?)
             If PupilID_PupilLK IsNot Nothing Then
-                PupilID_PupilLK.Disability3 = value
+                PupilID_PupilLK.LKPupilModel.Disability3 = value
             End If
         End Set
     End Property
@@ -620,7 +620,7 @@ Partial Public Class PupilExamViewModel
         End Get
         Set(ByVal value As Guid?)
             If PupilID_PupilLK IsNot Nothing Then
-                PupilID_PupilLK.Disability4 = value
+                PupilID_PupilLK.LKPupilModel.Disability4 = value
             End If
         End Set
     End Property
@@ -664,7 +664,7 @@ Partial Public Class PupilExamViewModel
         End Get
         Set(ByVal value As Guid?)
             If PupilID_PupilLK IsNot Nothing Then
-                PupilID_PupilLK.Disability5 = value
+                PupilID_PupilLK.LKPupilModel.Disability5 = value
             End If
         End Set
     End Property
@@ -708,7 +708,7 @@ Partial Public Class PupilExamViewModel
         End Get
         Set(ByVal value As Guid?)
             If PupilID_PupilLK IsNot Nothing Then
-                PupilID_PupilLK.Disability6 = value
+                PupilID_PupilLK.LKPupilModel.Disability6 = value
             End If
         End Set
     End Property
@@ -752,7 +752,7 @@ Partial Public Class PupilExamViewModel
         End Get
         Set(ByVal value As Guid?)
             If PupilID_PupilLK IsNot Nothing Then
-                PupilID_PupilLK.Disability7 = value
+                PupilID_PupilLK.LKPupilModel.Disability7 = value
             End If
         End Set
     End Property
@@ -796,7 +796,7 @@ Partial Public Class PupilExamViewModel
         End Get
         Set(ByVal value As Guid?)
             If PupilID_PupilLK IsNot Nothing Then
-                PupilID_PupilLK.Disability8 = value
+                PupilID_PupilLK.LKPupilModel.Disability8 = value
             End If
         End Set
     End Property
@@ -846,7 +846,7 @@ Partial Public Class PupilExamViewModel
             ' The value is written only when a record is linked. Otherwise, reading it back gives
             ' 0.
             If PupilID_PupilLK IsNot Nothing Then
-                PupilID_PupilLK.SchoolYearOffset = value
+                PupilID_PupilLK.LKPupilModel.SchoolYearOffset = value
             End If
         End Set
     End Property
@@ -899,7 +899,7 @@ Partial Public Class PupilExamViewModel
         End Get
         Set(ByVal value As String)
             If PupilID_PupilLK IsNot Nothing Then
-                PupilID_PupilLK.BeenInCare = value
+                PupilID_PupilLK.LKPupilModel.BeenInCare = value
             End If
         End Set
     End Property
@@ -981,7 +981,7 @@ Partial Public Class PupilExamViewModel
         End Get
         Set(ByVal value As String)
             If PupilID_PupilLK IsNot Nothing Then
-                PupilID_PupilLK.TimeInCare = value
+                PupilID_PupilLK.LKPupilModel.TimeInCare = value
             End If
         End Set
     End Property
@@ -1031,7 +1031,7 @@ Partial Public Class PupilExamViewModel
         End Get
         Set(ByVal value As Boolean)
             If PupilID_PupilLK IsNot Nothing Then
-                PupilID_PupilLK.YoungCarer = value
+                PupilID_PupilLK.LKPupilModel.YoungCarer = value
             End If
         End Set
     End Property

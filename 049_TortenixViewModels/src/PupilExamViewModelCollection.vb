@@ -41,7 +41,7 @@ Public Class PupilExamViewModelCollection
             vmList.Clear()
 
             For Each Model As PupilExamModel In ServerReply.ModelList
-                Dim NewViewModel As New PupilExamViewModel(Me, IsDependancyViewModel:=True)
+                Dim NewViewModel As New PupilExamViewModel(Me, Attach:=True)
                 NewViewModel.ItemModelBase = Model
             Next
 
@@ -61,7 +61,7 @@ Public Class PupilExamViewModelCollection
         vmList = New System.Collections.ObjectModel.ObservableCollection(Of PupilExamViewModel)
 
         For Each Model As PupilExamModel In ItemList
-            Dim NewViewModel As New PupilExamViewModel(Me, IsDependancyViewModel:=True) With {.ItemModel = Model}
+            Dim NewViewModel As New PupilExamViewModel(Me, Attach:=True) With {.ItemModel = Model}
         Next
 
         If vmList.Count > 0 Then SetSelected(-1, True)
@@ -70,7 +70,7 @@ Public Class PupilExamViewModelCollection
     End Sub
 
     Public Function Add(PupilExamModel As PupilExamModel) As PupilExamViewModel
-        Dim NewViewModel As New PupilExamViewModel(Me, IsDependancyViewModel:=True)
+        Dim NewViewModel As New PupilExamViewModel(Me, Attach:=True)
         NewViewModel.ID = PupilExamModel.PupilExam
         NewViewModel.ItemModelBase = PupilExamModel
 
@@ -191,7 +191,7 @@ Public Class PupilExamViewModelCollection
                 'Clear existing List
                 vmList.Clear()
 
-                Dim NewViewModel As New PupilExamViewModel(Me, IsDependancyViewModel:=True)
+                Dim NewViewModel As New PupilExamViewModel(Me, Attach:=True)
                 NewViewModel.ItemModelBase = ServerReply.Model
 
                 If Not IsDependancyViewModel Then

@@ -744,7 +744,7 @@ Partial Public Class PupilViewModel
       Else
         ' The year is derived from the configured start month, DOB and the stored offset. If no
         ' list key matches, FirstOrDefault gives the default pair.
-        Dim scm As Integer = Tortenix.Xperios.Models.PupilModel.SchoolYear(EnsembleViewModel.CurrentConfiguration.StartSchoolYearMonth, Me.DOB, Me.SchoolYearOffset)
+        Dim scm As Integer = Tortenix.Models.PupilModel.SchoolYear(EnsembleViewModel.CurrentConfiguration.StartSchoolYearMonth, Me.DOB, Me.SchoolYearOffset)
 
         Return Me.AvailableSchoolYearsLK.Where(Function(x) x.Key = scm).FirstOrDefault
       End If
@@ -758,7 +758,7 @@ Partial Public Class PupilViewModel
         ' Offset = chosen key minus the age-derived year. For example, an age-derived year of 4
         ' and a chosen key of 5 store 1. DOB must be set here, since Value on an empty Nullable
         ' throws InvalidOperationException.
-        Dim scm As Integer = Tortenix.Xperios.Models.PupilModel.SchoolYearFromAge(EnsembleViewModel.CurrentConfiguration.StartSchoolYearMonth, Me.DOB.Value)
+        Dim scm As Integer = Tortenix.Models.PupilModel.SchoolYearFromAge(EnsembleViewModel.CurrentConfiguration.StartSchoolYearMonth, Me.DOB.Value)
         Me.SchoolYearOffset = (value.Key - scm)
       End If
       ' The record is marked modified on every assignment, even when the chosen key is
@@ -771,7 +771,7 @@ Partial Public Class PupilViewModel
   ''' </summary>
   Public ReadOnly Property AvailableSchoolYearsLK As Dictionary(Of Integer, String)
     Get
-      Return Tortenix.Xperios.Models.PupilModel.GetSchoolYears(EnsembleViewModel.CurrentConfiguration.CultureCode)
+      Return Tortenix.Models.PupilModel.GetSchoolYears(EnsembleViewModel.CurrentConfiguration.CultureCode)
     End Get
   End Property
 
@@ -790,7 +790,7 @@ Partial Public Class PupilViewModel
           ' Assigning that pair through SchoolYear_SchoolYearLK then stores it back as an
           ' offset.
           Me.SchoolYearOffset = 0
-          Dim scm As Integer = Tortenix.Xperios.Models.PupilModel.SchoolYear(EnsembleViewModel.CurrentConfiguration.StartSchoolYearMonth, Me.DOB, Me.SchoolYearOffset)
+          Dim scm As Integer = Tortenix.Models.PupilModel.SchoolYear(EnsembleViewModel.CurrentConfiguration.StartSchoolYearMonth, Me.DOB, Me.SchoolYearOffset)
 
           Me.SchoolYear_SchoolYearLK = Me.AvailableSchoolYearsLK.Where(Function(x) x.Key = scm).FirstOrDefault
         Else

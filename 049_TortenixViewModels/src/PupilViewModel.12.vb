@@ -205,11 +205,9 @@ Partial Public Class PupilViewModel
                                  ' been cleared between scheduling and running.
                                  If Contact1ID Is Nothing Then Exit Function
                                  If Contact1ID.HasValue Then
-                                     Dim AdultResultsModel = Await GetProxy.GetContacts(Contact1ID, withGroups:=False, ActiveOnly:=False)
-                                     If Not AdultResultsModel Is Nothing AndAlso AdultResultsModel.Data.Count > 0 Then
-                                         ' Only the first match is kept, even if the lookup
-                                         ' returns several.
-                                         Contact1ID_ContactViewModel = New ContactViewModel(AdultResultsModel.Data.First)
+                                     Dim AdultResultsModel = Await New Tortenix.DataProxy.ContactProxy().GetContactAsync(Contact1ID.Value)
+                                     If Not AdultResultsModel Is Nothing AndAlso AdultResultsModel.Model IsNot Nothing Then
+                                         Contact1ID_ContactViewModel = New ContactViewModel() With {.ItemModel = AdultResultsModel.Model}
                                      End If
                                  End If
                              End Function)
@@ -219,9 +217,9 @@ Partial Public Class PupilViewModel
                 If Contact1RelationshipType.HasValue AndAlso Contact1RelationshipTypeDsc Is Nothing Then
                     Task.Run(Async Function()
                                  If Contact1RelationshipType.HasValue Then
-                                     Dim RelationshipTypes = (Await GetProxy.GetContactDetailTypes(Contact1RelationshipType)).Data
-                                     If Not RelationshipTypes Is Nothing AndAlso RelationshipTypes.Count > 0 Then
-                                         Contact1RelationshipTypeDsc = RelationshipTypes.First.vmDsc
+                                     Dim RelationshipType = (Await New Tortenix.DataProxy.RelationshipTypeProxy().RelationshipTypeLookupItemAsync(Contact1RelationshipType.Value)).Model
+                                     If Not RelationshipType Is Nothing Then
+                                         Contact1RelationshipTypeDsc = RelationshipType.RelationshipTypeDsc
                                      End If
                                  End If
                              End Function)
@@ -230,9 +228,9 @@ Partial Public Class PupilViewModel
                     Task.Run(Async Function()
                                  If Contact2ID Is Nothing Then Exit Function
                                  If Contact2ID.HasValue Then
-                                     Dim AdultResultsModel = Await GetProxy.GetContacts(Contact2ID, withGroups:=False, ActiveOnly:=False)
-                                     If Not AdultResultsModel Is Nothing AndAlso AdultResultsModel.Data.Count > 0 Then
-                                         Contact2ID_ContactViewModel = New ContactViewModel(AdultResultsModel.Data.First)
+                                     Dim AdultResultsModel = Await New Tortenix.DataProxy.ContactProxy().GetContactAsync(Contact2ID.Value)
+                                     If Not AdultResultsModel Is Nothing AndAlso AdultResultsModel.Model IsNot Nothing Then
+                                         Contact2ID_ContactViewModel = New ContactViewModel() With {.ItemModel = AdultResultsModel.Model}
                                      End If
                                  End If
                              End Function)
@@ -240,9 +238,9 @@ Partial Public Class PupilViewModel
                 If Contact2RelationshipType.HasValue AndAlso Contact2RelationshipTypeDsc Is Nothing Then
                     Task.Run(Async Function()
                                  If Contact2RelationshipType.HasValue Then
-                                     Dim RelationshipTypes = (Await GetProxy.GetContactDetailTypes(Contact2RelationshipType)).Data
-                                     If Not RelationshipTypes Is Nothing AndAlso RelationshipTypes.Count > 0 Then
-                                         Contact2RelationshipTypeDsc = RelationshipTypes.First.vmDsc
+                                     Dim RelationshipType = (Await New Tortenix.DataProxy.RelationshipTypeProxy().RelationshipTypeLookupItemAsync(Contact2RelationshipType.Value)).Model
+                                     If Not RelationshipType Is Nothing Then
+                                         Contact2RelationshipTypeDsc = RelationshipType.RelationshipTypeDsc
                                      End If
                                  End If
                              End Function)

@@ -183,7 +183,7 @@ Partial Public Class PupilViewModel
                     Else
                         ' A modified pupil missing from the open list is left out. Only the first
                         ' row with a matching PupilID is refreshed.
-                        Dim _LKPupilViewModel As LKPupilViewModel = LKPupilViewModelCollection.vmLK.Where(Function(Item) Item.PupilID = Me.PupilID).FirstOrDefault
+                        Dim _LKPupilViewModel As LKPupilViewModel = LKPupilViewModelCollection.vmLK.Where(Function(Item) Item.ID = Me.PupilID).FirstOrDefault
                         If _LKPupilViewModel IsNot Nothing Then
                             _LKPupilViewModel.LKPupilModel = _LKPupilModel
                         End If
@@ -197,7 +197,7 @@ Partial Public Class PupilViewModel
             Dim _LKPupilModel As LKPupilModel
 
             If Not LKPupilViewModelCollection Is Nothing Then
-                _LKPupilViewModel = LKPupilViewModelCollection.vmLK.Where(Function(Item) Item.PupilID = Me.PupilID).FirstOrDefault
+                _LKPupilViewModel = LKPupilViewModelCollection.vmLK.Where(Function(Item) Item.ID = Me.PupilID).FirstOrDefault
                 If _LKPupilViewModel IsNot Nothing Then
                     _LKPupilModel = _LKPupilViewModel.LKPupilModel
                     ' The row is removed only when it is found. The sync delete below runs even

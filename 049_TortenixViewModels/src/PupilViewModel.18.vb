@@ -49,7 +49,7 @@ Partial Public Class PupilViewModel
         ' Consents load once; later calls skip the server and return a fresh reply context.
         If Me.ContactConsentViewModelCollection Is Nothing Then
             Me.ContactConsentViewModelCollection = New ContactConsentViewModelCollection
-            Dim rc As ServerReplyContext = Await Me.ContactConsentViewModelCollection.LoadContactConsentLookupsForContactAsync(Me.ID, Tortenix.Models.LookupCategoryEnum.Pupil)
+            Dim rc As ServerReplyContext = Await Me.ContactConsentViewModelCollection.LoadContactConsentLookupsForContactAsync(Me.ID, TortenixEnums.ContactCategoryEnum.Pupil)
             ' Raised after the await so visibility reflects the loaded consents.
             RaisePropertyChanged("PupilConsentDetails_Visible")
             Return rc

@@ -145,7 +145,7 @@ Public Class SchoolActivityWB
     ''' teacher per session. Entries are only attached to the year's diary collection; nothing is
     ''' saved here. Returns a failed context only for missing term data or a session-count mismatch.
     ''' </summary>
-    Private Function CreateSchedule(ActivityPlanViewModel As ActivityPlanViewModel, ActivityPlanYearViewModel As ActivityPlanYearViewModel, AcademicYearViewModel As AcademicYearViewModel, ContactCategory As Integer, DayNo As Integer, StartTime As Date, Duration As Integer, VenueRoom As Guid, VenueName As String, RoomDsc As String, NoOfSessionList As List(Of Integer), TeacherList As Dictionary(Of Guid, List(Of UnAvailableTime)), VenueUnavailableList As List(Of UnAvailableTime)) As ServerReplyContext
+    Private Function CreateSchedule(ActivityPlanViewModel As ActivityPlanViewModel, ActivityPlanYearViewModel As ActivityPlanYearViewModel, AcademicYearViewModel As AcademicYearViewModel, ContactCategory As Integer, DayNo As Integer, StartTime As Date, Duration As Integer, VenueRoom As Guid, VenueName As String, RoomDsc As String, NoOfSessionList As List(Of Integer), TeacherList As Dictionary(Of Guid, List(Of PupilActivityWB.UnAvailable)), VenueUnavailableList As List(Of PupilActivityWB.UnAvailable)) As ServerReplyContext
         Dim context As New ServerReplyContext
         ' With LinkedToTerms the list must hold one session count per term of the academic year,
         ' in term order. Otherwise it must hold exactly one count for the whole year. Each failure
@@ -312,7 +312,7 @@ Public Class SchoolActivityWB
         Return retVal
     End Function
 
-    Private Function IsDateTimeAvailable(DiaryDate As Date, UnAvailableList As List(Of UnAvailableTime)) As Boolean
+    Private Function IsDateTimeAvailable(DiaryDate As Date, UnAvailableList As List(Of PupilActivityWB.UnAvailable)) As Boolean
         Return True
     End Function
 
@@ -584,11 +584,11 @@ SkipCentre:
             ' contact category and service type used for the plan and the tuition records.
             If Me.CentreID <> Guid.Empty Then
                 Me.VenueID = Me.CentreID
-                ContactCategory = ServiceTypeCategory.Centre
+                ContactCategory = ContactCategory.Centre
                 Me.ServiceType = Parent.CentreDirectServiceType
             Else
                 Me.VenueID = Me.SchoolID
-                ContactCategory = ServiceTypeCategory.School
+                ContactCategory = ContactCategory.School
                 Me.ServiceType = Parent.SchoolDirectServiceType
             End If
             'Activity PlanID
@@ -735,7 +735,7 @@ SkipRemission:
                     Me.ParentID = LinkedParent.ParentID
                 Else
                     Dim ContactProxy As New ContactProxy
-                    Dim ContextContacts As ServerObjectListReplyContext(Of Guid) = Await ContactProxy.SelectLookupMatchingIndividualAsync(Me.ParentTitle, Me.ParentFirstName, Me.ParentLastName, ServiceTypeCategory.Parent, Me.AddressLine1, Me.PrivateEmail, Me.LandLine, Me.Mobile)
+                    Dim ContextContacts As ServerObjectListReplyContext(Of Guid) = Await ContactProxy.SelectLookupMatchingIndividualAsync(Me.ParentTitle, Me.ParentFirstName, Me.ParentLastName, 258, Me.AddressLine1, Me.PrivateEmail, Me.LandLine, Me.Mobile)
                     If Not ContextContacts.Success Then
                         ErrorAction("Cross Ref failed " & ContextContacts.ErrorContext.Message)
                         Return False
@@ -1260,8 +1260,8 @@ SkipRemission:
                 End With
                 Dim ActivityPlanYearViewModel As New ActivityPlanYearViewModel(ActivityPlanViewModel.ActivityPlanYearViewModelCollection, True, ActivityPlanYearModel, Nothing)
                 ActivityPlanYearViewModel.DiaryViewModelCollection = New DiaryViewModelCollection
-                Dim TeacherList As New Dictionary(Of Guid, List(Of UnAvailableTime))
-                Dim VenueUnavailableList As New List(Of UnAvailableTime)
+                Dim TeacherList As New Dictionary(Of Guid, List(Of PupilActivityWB.UnAvailable))
+                Dim VenueUnavailableList As New List(Of PupilActivityWB.UnAvailable)
                 ' Terms 1 to 3 are always listed, and terms 4 to 6 only when above zero. In a year
                 ' of 3 terms, Term1Weeks to Term3Weeks of 12, 11 and 12 give three counts and
                 ' pass. The same row with Term4Weeks 5 gives four counts and fails the count
@@ -1282,7 +1282,7 @@ SkipRemission:
                 ' Only the plan's one teacher, if any, is checked, with an empty unavailability
                 ' list.
                 If ActivityPlanIL.TeacherID <> Guid.Empty Then
-                    TeacherList.Add(ActivityPlanIL.TeacherID, New List(Of UnAvailableTime))
+                    TeacherList.Add(ActivityPlanIL.TeacherID, New List(Of PupilActivityWB.UnAvailable))
                 End If
                 ' Nothing for VenueRoom arrives as Guid.Empty, so no room is set on the diary
                 ' entries.
@@ -1467,7 +1467,7 @@ SkipSchedule:
                     DiaryModel.ActivityPlanYear = vmAcademicYearViewModel.ActivityPlanYear
                     DiaryModel.SessionNo = Diary.SessionNo
                     DiaryModel.ParentSessionNo = 0
-                    DiaryModel.ContactCategory = ServiceTypeCategory.Pupil
+                    DiaryModel.ContactCategory = ContactCategory.Pupil
                     DiaryModel.Duration = Me.Duration
                     DiaryModel.StartDateTime = Diary.StartDateTime
                     DiaryModel.TaskResult = Nothing

@@ -30,34 +30,18 @@ Partial Public Class StudyMemberViewModel
                 ' above starts another load.
                 Threading.Tasks.Task.Run(
                             Async Function() As Task
-                                ' This assignment, the subscriptions and all events below run
-                                ' on the task's thread, not on the thread that read the
-                                ' property.
-                                Me.m_AuditionApplicant_AuditionApplicantLK = Await LKAuditionApplicantViewModel.GetLKAuditionApplicantViewModelAsync(Me.AuditionApplicant)
-                                ' When the lookup returns Nothing, the cache stays empty, so
+                                ' This assignment and the events below run on the task's
+                                ' thread, not on the thread that read the property.
+                                Dim Reply = Await New AuditionApplicantProxy().AuditionApplicantLookupItemAsync(Me.AuditionApplicant.Value)
+                                If Reply.Success AndAlso Reply.Model IsNot Nothing Then
+                                    Me.m_AuditionApplicant_AuditionApplicantLK = New LKAuditionApplicantViewModel With {.LKAuditionApplicantModel = Reply.Model}
+                                End If
+                                ' When the lookup finds nothing, the cache stays empty, so
                                 ' the next read of the property tries the load again.
                                 If Not Me.m_AuditionApplicant_AuditionApplicantLK Is Nothing Then
-                                    ' Subscriptions are added on every successful load,
-                                    ' including reloads after AuditionApplicant changes to
-                                    ' another ID.
-                                    Me.m_AuditionApplicant_AuditionApplicantLK.LinkSubscribe(AddressOf Me.ChangeContact, Enumerations.LinkKey.CorePupil, Nothing)
-                                    ' Change and Reset notifications from the link raise
-                                    ' PropertyChanged for AuditionApplicant_DisplayName, so
-                                    ' the display name follows later edits to the linked
-                                    ' record.
-                                    Me.m_AuditionApplicant_AuditionApplicantLK.LinkSubscribe(NameOf(Me.AuditionApplicant_DisplayName), AddressOf Me.OnPropertyChanged, , {ViewModels.NotificationType.Change, ViewModels.NotificationType.Reset})
-
-                                    ' Call OnModified handlers
-                                    For Each handler In Me.m_ModifiedHandlers
-                                        ' Handlers run only after the new link is stored, so
-                                        ' they see the loaded data rather than the previous
-                                        ' link.
-                                        handler()
-                                    Next
-
-                                    ' Fire PropertyChanged Event for Fields Parities
-                                    For Each field In Me.GetProperties(GetType(LKAuditionApplicantViewModel))
-                                        Me.OnPropertyChanged(field)
+                                    ' Fire PropertyChanged for the fields read through the link
+                                    For Each field In Me.GetType.GetProperties().Where(Function(p) p.Name.StartsWith("AuditionApplicant_"))
+                                        RaisePropertyChanged(field.Name)
                                     Next
                                 End If
                             End Function

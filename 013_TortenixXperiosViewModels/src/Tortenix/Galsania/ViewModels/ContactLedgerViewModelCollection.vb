@@ -27,7 +27,7 @@ Namespace Global.Tortenix.Xperios.ViewModels
                         For Each lKModel In SvrReply.ModelList
                             ' This is a linear scan per returned model. For example, 200 invoices
                             ' checked against 500 listed entries is 100,000 comparisons.
-                            If Not VmList.Any(Function(x) x.ModelState.ModelId = lKModel.DLInvoiceModel.ModelId) Then
+                            If Not VmList.Any(Function(x) x.ID = lKModel.ID) Then
                                 Dim vm As New DLInvoiceViewModel(Me, True, Nothing, New LKDLInvoiceViewModel() With {.LKDLInvoiceModel = lKModel}, False)
                                 vm.ShowDebtor = False
                             End If
@@ -85,7 +85,7 @@ Namespace Global.Tortenix.Xperios.ViewModels
                     For Each lKModel In SvrReply.ModelList
                         ' The ModelId check is what stops a retry after a partial failure from
                         ' creating duplicate entries for kinds that already loaded.
-                        If Not VmList.Any(Function(x) x.ModelState.ModelId = lKModel.DLAdjustmentModel.ModelId) Then
+                        If Not VmList.Any(Function(x) x.ID = lKModel.ID) Then
                             Dim vm As New DLAdjustmentViewModel(Me, True, Nothing, New LKDLAdjustmentViewModel() With {.LKDLAdjustmentModel = lKModel}, False)
                         End If
                     Next
@@ -100,7 +100,7 @@ Namespace Global.Tortenix.Xperios.ViewModels
                 Dim SvrReply = Await Proxy.DLReceiptLookupByDebtorAsync(Debtor)
                 If SvrReply.Success Then
                     For Each lKModel In SvrReply.ModelList
-                        If Not VmList.Any(Function(x) x.ModelState.ModelId = lKModel.DLReceiptModel.ModelId) Then
+                        If Not VmList.Any(Function(x) x.ID = lKModel.ID) Then
                             Dim vm As New DLReceiptViewModel(Me, True, Nothing, New LKDLReceiptViewModel() With {.LKDLReceiptModel = lKModel}, False)
                         End If
                     Next
@@ -113,7 +113,7 @@ Namespace Global.Tortenix.Xperios.ViewModels
                 Dim SvrReply = Await Proxy.DLRefundLookupByDebtorAsync(Debtor)
                 If SvrReply.Success Then
                     For Each lKModel In SvrReply.ModelList
-                        If Not VmList.Any(Function(x) x.ModelState.ModelId = lKModel.DLRefundModel.ModelId) Then
+                        If Not VmList.Any(Function(x) x.ID = lKModel.ID) Then
                             Dim vm As New DLRefundViewModel(Me, True, Nothing, New LKDLRefundViewModel() With {.LKDLRefundModel = lKModel}, False)
                         End If
                     Next
@@ -126,7 +126,7 @@ Namespace Global.Tortenix.Xperios.ViewModels
                 Dim SvrReply = Await Proxy.DLJournalLookupByDebtorAsync(Debtor)
                 If SvrReply.Success Then
                     For Each lKModel In SvrReply.ModelList
-                        If Not VmList.Any(Function(x) x.ModelState.ModelId = lKModel.DLJournalModel.ModelId) Then
+                        If Not VmList.Any(Function(x) x.ID = lKModel.ID) Then
                             Dim vm As New DLJournalViewModel(Me, True, Nothing, New LKDLJournalViewModel() With {.LKDLJournalModel = lKModel}, False)
                         End If
                     Next

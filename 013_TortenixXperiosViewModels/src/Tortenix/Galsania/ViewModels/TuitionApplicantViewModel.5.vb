@@ -288,9 +288,6 @@ Namespace Global.Tortenix.Xperios.ViewModels
             End Select
 
         End Function
-        Public Overrides Async Function GetPupilActivityAsync() As Task(Of Core.ServerReplyContext)
-            Return Await MyBase.GetPupilActivityAsync()
-        End Function
 
         Public Overrides Function UserCodeCheckVisibility(PropertyName As String) As TortenixCoreEnums.CheckVisibilityEnum
             Dim EditDetail As Boolean = If(ParentCollection.PupilActivityViewMode = IPupilActivityViewModelCollection.PupilActivityViewModeEnum.EditDetail OrElse ParentCollection.PupilActivityViewMode = IPupilActivityViewModelCollection.PupilActivityViewModeEnum.AddPupil, True, DisplayMode = IPupilActivityViewModel.DisplayModeEnum.OfferMode)
