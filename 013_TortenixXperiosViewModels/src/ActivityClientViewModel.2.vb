@@ -32,14 +32,7 @@ Partial Public Class PupilActivityViewModelCollection
             For Each objAppModel In pobjProxyReply.ModelList
 
 
-                Dim pobjAppVM As New HireViewModel(Rootviewmodel:=Me,
-                                               ReferenceRecord:=True,
-                                               ServiceTypeModel:=Nothing,
-                                                PupilModel:=Nothing) With {
-                                                                     .LKViewModel = New LKHireViewModel With
-                                                                                    {
-                                                                                        .LKHireModel = objAppModel
-                                                                                    },
+                Dim pobjAppVM As New HireViewModel(Me, True, Nothing, New LKHireViewModel With {.LKHireModel = objAppModel}, False) With {
                                                                         .IsAwaitingProvide = True
                                                                      }
 

@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
 Imports SkiaSharp
-Imports Tortenix.Xperios.ViewModels.IPupilActivityViewModelCollection
 
 Partial Public Class PupilActivityViewModelCollection
     Inherits ListBaseViewModelCollection(Of IPupilActivityViewModel)
@@ -163,7 +162,7 @@ Partial Public Class PupilActivityViewModelCollection
 
         ' Requires at least one selection, and every selected item must be a
         ' TuitionApplicantViewModel; the first item's OrderedOn becomes the start date for all.
-        Dim sd As Date? = CType(SelectedViewModelList(0), TuitionApplicantViewModel).OrderedOn
+        Dim sd As Date? = CType(SelectedViewModelList(0), TuitionApplicantViewModel).NewStartDate
         For Each vm In SelectedViewModelList
             With Await CType(vm, TuitionApplicantViewModel).DefineEditStartDateAsync(sd)
                 If Not .Success Then

@@ -12,7 +12,6 @@ Imports Tortenix.Xperios.Models.PayrollSchemeModelModule
 Imports Tortenix.Xperios.Models.XperiosEnums
 
 Partial Public Class ActivityPlanViewModel
-    Implements iSchoolDebtor, iFinancialBase, ISchoolYearNavigationTemplate, IDraggable
 
 #Region "VSEditor"
 
@@ -330,7 +329,7 @@ Partial Public Class ActivityPlanViewModel
 
 #Region "Properties"
 
-    Public Property SchoolDebtor As Guid Implements iSchoolDebtor.SchoolDebtor
+    Public Property SchoolDebtor As Guid
 
     Public ReadOnly Property IsAllowance As Boolean
         Get

@@ -54,65 +54,21 @@ Partial Public Class ActivityPlanViewModel
 
 #Region "Commit Changes To Activity"
 	Public Async Function CommitExistingActivityAsync(ByVal AmendTimeAndDuration As Boolean) As Task(Of ServerReplyContext)
-		' If several academic years changed, the last non-empty one in the change log sets the
-		' plan dates.
-		For Each Item As LKAcademicYearViewModel In CurrentAcademicYearViewModelProxy.List.ChangeLog.Values
-			If Not Item Is Nothing Then
-				StartDate = Item.StartDate
-				EndDate = Item.EndDate
-			End If
-		Next
-
-		For Each ActivityPlanYearModel As DataProxy.ActivityPlanYearProxy In CurrentActivityPlanYearViewModelProxy.List.AllItems
-			For Each ItemVM As ActivityPlanYearViewModel In ActivityPlanYearModel.ViewModelList.Values()
-				For Each Item As LKAcademicYearViewModel In CurrentAcademicYearViewModelProxy.List.ChangeLog.Values
-					If Not Item Is Nothing Then
-						If Item.ModifiedProperties.ContainsKey(NameOf(LKAcademicYearViewModel.StartDate)) = True OrElse Item.ModifiedProperties.ContainsKey(NameOf(LKAcademicYearViewModel.EndDate)) = True Then
-							If AmendTimeAndDuration = False Then
-								' When only the time is kept, a year that runs across the academic
-								' start is cut to end there. For example, 1 Aug to 30 Sep with a
-								' start of 1 Sep ends on 1 Sep.
-								If ItemVM.StartDate < Item.StartDate AndAlso ItemVM.EndDate > Item.StartDate Then
-									ItemVM.EndDate = Item.StartDate
-								End If
-								' A year that runs across the academic end starts there instead. A
-								' year spanning both dates is only cut at the start, because its
-								' end has already moved.
-								If ItemVM.StartDate < Item.EndDate AndAlso ItemVM.EndDate > Item.EndDate Then
-									ItemVM.StartDate = Item.EndDate
-								End If
-							End If
-						End If
-					End If
-				Next
-
-				' Every year is committed, whether or not it was clipped.
-				Await ItemVM.CommitModifiedChangesAsync()
-			Next
-		Next
-
-
-		Dim rtn As ServerLKModelListReplyContext(Of Models.LKActivityPlanYearModel) = Await CurrentActivityPlanYearViewModelProxy.List.GetAllModfiedItemsAsync(Os)
-		If rtn.Success = False Then
-			System.Diagnostics.Debug.WriteLine("Failed to get modified items " & rtn.ErrorContext.ToString())
-		Else
-			' Modified plan years take the plan's dates only if the modified items were fetched. A
-			' failed fetch is only logged.
-			For Each modifieditem As Models.ILKActivityPlanYearModel In CurrentActivityPlanYearViewModelProxy.List.ChangeLog.Values
-				modifieditem.ActivityPlanLkvm.EndDate = EndDate
-				modifieditem.ActivityPlanLkvm.StartDate = StartDate
-			Next
+		' The plan's years are saved first, then the plan itself, as UpdateActivityPlansAsync does.
+		' A failed step returns its reply and the later steps are skipped.
+		Dim Rtn As ServerReplyContext = Await ActivityPlanYearViewModelCollection.UpdateActivityPlanYearsAsync()
+		If Rtn.Success = False Then
+			System.Diagnostics.Debug.WriteLine("Save ActivityPlanYearViewModelCollection failed " & Rtn.ErrorContext.ToString())
+			Return Rtn
 		End If
 
-
-		Dim Rtn1 As ServerReplyContext = Await CommitModifiedChangesAsync()
+		Dim Rtn1 As ServerReplyContext = Await SaveDataAsync()
 		If Rtn1.Success = False Then
 			System.Diagnostics.Debug.WriteLine("Save ActivityPlanViewModel failed " & Rtn1.ErrorContext.ToString())
 		End If
 
-		' The plan's own save result is returned, not the results from the years.
+		' The plan's own save result is returned.
 		Return Rtn1
-
 	End Function
 #End Region
 #Region "Add Pupil"
@@ -121,7 +77,7 @@ Partial Public Class ActivityPlanViewModel
 		dialogvm.InitialiseViewModel()
 
 		Await dialogvm.InitialiseDataloadAsync()
-		dialogvm.IconPath = RootViewModel.ToolBarItems.Where(Function(x) x.ButtonKey = "addnew").FirstOrDefault.ButtonPath 'to make it the correct icon for dialog, hacky but works
+		dialogvm.IconPath = RootViewModel.ToolBarItems.Where(Function(x) x.ToolBarItemKey = "addnew").FirstOrDefault.ButtonPath 'to make it the correct icon for dialog, hacky but works
 		dialogvm.ActivityPlanDsc = ActivityPlanDsc
 		dialogvm.ActivityPlanYearViewModel = ActivityPlanYearViewModelCollection.CurrentListViewModel
 		Dim DiscView As Object = CType(Bootstrapper.Resolve(GetType(IViewLoader)), IViewLoader).GetDialogView("ucAddPupilManager", dialogvm)
@@ -133,6 +89,7 @@ Partial Public Class ActivityPlanViewModel
 			}
 
 		'set dialog close and save action
+		m_AddPupilManagerViewModel = dialogvm
 		dialogvm.CloseAction = AddressOf OnCloseDialog
 		dialogvm.SaveAction = AddressOf SaveCloseDialogAsync
 
@@ -142,6 +99,20 @@ Partial Public Class ActivityPlanViewModel
 
 		dialogvm.ToolbarCoordinator.RefreshToolbarInline()
 	End Function
+
+	Private m_AddPupilManagerViewModel As AddPupilManagerViewModel
+
+	Private Sub OnCloseDialog()
+		DisplayContainerViewModel.FlyinPanelShow = False
+	End Sub
+
+	''' <summary>
+	''' The dialog's save: its pupils are added to the plan, then the fly-in is closed.
+	''' </summary>
+	Private Sub SaveCloseDialogAsync()
+		m_AddPupilManagerViewModel.SavePupils()
+		DisplayContainerViewModel.FlyinPanelShow = False
+	End Sub
 
 #End Region
 End Class

@@ -71,7 +71,7 @@ Partial Public Class PupilActivityViewModelCollection
  'Load Available Auditions
  '========================
 
- Public Async Function LoadAvailableAuditionsAsync() As Task Implements IActivityClientViewModel.LoadAvailableAuditionsAsync
+ Public Async Function LoadAvailableAuditionsAsync() As Task
 
   Dim objServerReplyContext As ServerReplyContext
 
@@ -120,33 +120,6 @@ Partial Public Class PupilActivityViewModelCollection
 
  End Function
 
- ''' <summary>
- ''' Submit Audition.
- ''' </summary>
- Private Async Function SubmitAuditionAsync(ByVal LKAuditionViewModel As LKAuditionViewModel) As Task(Of ServerReplyContext)
-
-  Dim objServerReplyContext As New ServerReplyContext
-
-  For Each objActivityViewModel As IPupilActivityViewModel In VmList
-
-   'Only transfer is activity is present (checked)
-
-   If objActivityViewModel.IsPresent = True Then
-
-   End If
-
-  Next
-
-  'Flick to final activity.
-  '========================
-
-
-  Await RefreshCollectionListAsync(DataEnums.SetCurrentRecordEnum.FindIndex, ActivityCount)
-
-
-  Return objServerReplyContext
-
- End Function
 
  'Transferred from groups.
  '========================
@@ -172,8 +145,8 @@ Partial Public Class PupilActivityViewModelCollection
     'This particular transferred from is doubled up, we only need 1.
     '===============================================================
 
-    If VmList.Any(Function(f) CType(f, GroupMemberViewModel).LKViewModel.LKGroupMemberModel.Pupil.Identity =
-                  objLKGroupMemberModel.Pupil.Identity) = False Then
+    If VmList.Any(Function(f) Nullable.Equals(CType(f, GroupMemberViewModel).LKGroupMemberViewModel.LKGroupMemberModel.PupilID,
+                  objLKGroupMemberModel.PupilID)) = False Then
 
      Dim objGroupMemberViewModel As New GroupMemberViewModel(Me, True, Nothing, Nothing, False) With {.LKViewModel = New LKGroupMemberViewModel With {.LKGroupMemberModel = objLKGroupMemberModel}}
 

@@ -284,7 +284,7 @@ Public Class BusManResourcesAssignedListViewModel
         Else
             ' The awaiting list is raised by name so the bound grid rebinds to the newly read hire
             ' list.
-            PupilActivityViewModelCollection.RaisePropertyChanged(NameOf(PupilActivityViewModelCollection.vmAwaitingProvideList))
+            PupilActivityViewModelCollection.RaisePropertyChanged("vmAwaitingProvideList")
             ' The provided date starts at the current date and time each time the list is
             ' reloaded.
             PupilActivityViewModelCollection.ProvidedSelectedDate = Date.Now

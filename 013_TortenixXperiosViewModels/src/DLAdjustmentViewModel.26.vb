@@ -10,8 +10,8 @@ Partial Public Class DLAdjustmentViewModel
     ''' The base class sees every command first; a command it has already processed is returned
     ''' without running the cases below.
     ''' </summary>
-    Public Overrides Async Function ExecuteCommandAsync(parameter As Object) As Task(Of CommandReplyContext)
-        Dim reply As CommandReplyContext = Await MyBase.ExecuteCommandAsync(parameter)
+    Public Overrides Async Function ProcessCommandAsync(parameter As Object) As Task(Of CommandReplyContext)
+        Dim reply As CommandReplyContext = Await MyBase.ProcessCommandAsync(parameter)
         If reply.CommandProcessed Then
             Return reply
         End If
@@ -26,7 +26,7 @@ Partial Public Class DLAdjustmentViewModel
             Case "Authorise"
                 reply = Await AuthoriseCreditAsync()
             Case Else
-                reply = Await MyBase.ExecuteCommandAsync(parameter)
+                reply = Await MyBase.ProcessCommandAsync(parameter)
         End Select
 
         Return reply

@@ -110,6 +110,33 @@ Partial Public Class DLAdjustmentViewModel
 
     End Function
 
+    ''' <summary>
+    ''' Rejects the adjustment request: saves the ledger with status "R", hides the related task
+    ''' and closes the screen.
+    ''' </summary>
+    Public Async Function RejectAuthoriseCreditAsync() As Task(Of CommandReplyContext)
+
+        Me.Status = "R"
+
+        Dim lSaveReply = Await Me.ContactLedgerViewModelCollection.UpdateListAsync(ObjectStateActionEnum.Save)
+
+        If Not lSaveReply.Success Then
+            DisplayErrorMessage("Save Credit Reject", lSaveReply.ErrorContext, Nothing)
+        End If
+
+        If Me.CommonTaskViewModel IsNot Nothing Then
+            Me.CommonTaskViewModel.Visible = False
+            Me.CommonTaskViewModel.ParentCollection.RaisePropertyChanged("TaskList")
+            Me.CommonTaskViewModel.ParentCollection.RaisePropertyChanged("CollectionVisible")
+            DirectCast(XperiosViewModel.DatabaseManagerViewModel, DatabaseManagerViewModel).AlterTaskCount(Me.CommonTaskViewModel.ParentCollection, -1)
+        End If
+
+        Me.CloseAction.Invoke()
+
+        Return New CommandReplyContext(True)
+
+    End Function
+
 
 #End Region
 
@@ -121,7 +148,11 @@ Partial Public Class DLAdjustmentViewModel
 
     End Function
 
-    Public Overrides Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
+    Public Overrides Async Function EnsureLedgerItemLoadedAsync() As Task(Of ServerReplyContext)
+        Return Await EnsureItemLoadedAsync()
+    End Function
+
+    Public Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
 
         'Load the item only if it is not already loaded
         If Me.ItemModel IsNot Nothing Then Return (New ServerReplyContext)

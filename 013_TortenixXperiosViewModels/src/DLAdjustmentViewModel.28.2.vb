@@ -24,129 +24,20 @@ Public Partial Class DLAdjustmentViewModel
 
 #Region " BaseViewModel overrides "
 
-#Region " Add event handlers "
-
-	Protected Overrides Sub AddEventHandlers()
-		' This overload of Add Event Handlers only exists for classes that inherit other ViewModel classes
-
-		' Call MyBase.AddEventHandlers() first to establish inherited event handlers in this inherited class
-		' This overload also ensures that all control event handlers in inherited forms are also established
-
-		MyBase.AddEventHandlers()
-
-		' Now Add any specific event handlers for this view model that need to be established here
-
-	End Sub
-
-#End Region
-
-#Region " Remove event handlers "
-
-	Protected Overrides Sub RemoveEventHandlers()
-		' This overload of Remove Event Handlers only exists for classes that inherit other ViewModel classes
-
-		' Call MyBase.RemoveEventHandlers() first to remove inherited event handlers in this inherited class
-
-		MyBase.RemoveEventHandlers()
-
-		' Now Remove any specific event handlers for this view model that need to be removed here
-
-	End Sub
 
 #End Region
 
 #End Region
 
-#End Region
-
-#Region " IDataRecordViewModel Implementation "
-
-	''' <summary>
-	''' A destructive update to the Database.
-	''' </summary>
-	''' <returns>The server reply.</returns>
-	Public Overrides Async Function BeforeUpdateUserCodeAsync() As Task(Of ServerReplyContext)
-		' Replacement for overridden method.
-#Region " Perform pre-processing prior to updating the Database "
-
-		' The base checks run first. Any failure returns before the adjustment is written, so no
-		' update or sync happens.
-		Dim Reply As ServerReplyContext
-
-		' Is this a DL_Adjustment?
-        Reply = Await MyBase.BeforeUpdateUserCodeAsync()
-
-        ' Are we good to proceed?
-        If Not Reply.Success Then Return Reply
-
-		' Update the DL_Adjustment
-		Dim Proxy As New DLAdjustmentProxy(MyBase.UseMaster, False)
-		' The ledger is synchronised only after this save succeeds.
-		Reply = Await Proxy.UpdateDLAdjustmentAsync(ItemModel)
-
-		' Good to continue?
-		If Not Reply.Success Then Return Reply
-
-		' Perform any additional processing
-		Reply = Await AfterUpdateUserCodeAsync()
-
-		' Good to continue?
-		If Not Reply.Success Then Return Reply
-
-		' Update the Ledger
-		Modified = False
-		' Modified is cleared before the environment sync, and the sync's outcome does not change
-		' the Reply returned to the caller.
-		Await UpdateLKDataAsync(Proxy)
-
-		Return Reply
-
-#End Region
-
-	End Function
-
-	''' <summary>
-	''' Performs additional processing after the DL_Adjustment has been updated.
-	''' </summary>
-	''' <returns>A Task(of ServerReplyContext) object.</returns>
-	Protected Overrides Async Function AfterUpdateUserCodeAsync() As Task(Of ServerReplyContext)
-
-#Region " Perform additional processing "
-
-		' Any failure returned here stops the update before the ledger is synchronised.
-		Return Await Task.FromResult(New ServerReplyContext())
-
-#End Region
-
-	End Function
 
 
 
 #Region " IDataRecordViewModelLookupPopulation "
 
 	''' <summary>
-	''' Populates the Lookups in this <see cref="IDataRecordViewModel"/>.
-	''' </summary>
-	''' <returns>True if successful, false otherwise.</returns>
-	Protected Overrides Async Function PopulateLookupsAsync() As Task(Of Boolean)
-
-#Region " Base Lookups "
-
-		' Populate any parent items Lookups
-		Await MyBase.PopulateLookupsAsync()
-
-#End Region
-
-		' Lookups are marked loaded whatever the base population returned.
-		LookupsLoaded = True
-		Return True
-
-	End Function
-
-	''' <summary>
 	''' Populates the Debtor Lookup in this DLAdjustmentViewModel.
 	''' </summary>
-    Protected Overrides Async Function PopulateDebtor_DebtorLookupAsync() As Task
+    Public Async Function PopulateDebtor_DebtorLookupAsync() As Task
 
         ' A cached lookup whose ID matches Debtor is reused. A changed Debtor forces a reload.
         If Me.m_Debtor_DebtorLK IsNot Nothing Then
@@ -182,12 +73,22 @@ Public Partial Class DLAdjustmentViewModel
 	''' Need to mimic the EnsureTransLineID_TransLineLKLoaded when Pupil 'Contact'
 	''' is not populated as it's value was not used in a LookupTable to populate it.
 	''' </summary>
-	Public Overrides Async Function EnsurePupilID_PupilLKLoadedAsync() As Task
+	Public Async Function EnsurePupilID_PupilLKLoadedAsync() As Task
 
-		' The base load runs first. This override then fetches the pupil contact only when PupilID
+		' The pupil lookup loads first. The pupil contact is then fetched only when PupilID
 		' has a value and no cached contact matches it.
-		Await MyBase.EnsurePupilID_PupilLKLoadedAsync()
 		If Not Me.PupilID.HasValue Then Exit Function
+		If Me.m_PupilID_PupilLK Is Nothing OrElse Me.m_PupilID_PupilLK.ID <> Me.PupilID.Value Then
+			Dim PupilReply = Await New PupilProxy(MyBase.UseMaster, False).PupilLookupItemAsync(Me.PupilID.Value)
+			If Not PupilReply.Success Then
+				BaseViewModel.DisplayErrorMessage("Lookup Pupil", PupilReply.ErrorContext, Nothing)
+				Exit Function
+			End If
+			Me.m_PupilID_PupilLK = New LKPupilViewModel With {.LKPupilModel = PupilReply.Model}
+			RaisePropertyChanged(NameOf(PupilID_PupilLK))
+			RaisePropertyChanged(NameOf(PupilID_DisplayName))
+			LookupPopulated(NameOf(PupilID_PupilLK))
+		End If
 		If LKPupilContactViewModel IsNot Nothing AndAlso LKPupilContactViewModel.ID = Me.PupilID Then Exit Function
 
 		Dim Reply = Await New ContactProxy().ContactLookupItemAsync(Me.PupilID.Value)
@@ -202,34 +103,9 @@ Public Partial Class DLAdjustmentViewModel
 
 	End Function
 
-	''' <summary>
-	''' Ensures that the <see cref="ContactLedgerViewModel.Debtor_DebtorLK"/> (LKDebtorViewModel Lookup for Debtor) exists in the DebtorLookup list, supporting async operations.
-	''' </summary>
-	Public Overrides Async Function EnsureDebtor_DebtorLKLoadedAsync() As Task
-
-		Await MyBase.EnsureDebtor_DebtorLKLoadedAsync()
-		Exit Function
-
-	End Function
 
 #End Region
 
-#End Region
 
-#Region " Commands "
-
-#Region " Refresh "
-
-
-	Public Overrides Sub Refresh()
-
-		Call MyBase.Refresh()
-		Exit Sub
-
-	End Sub
-
-#End Region
-
-#End Region
 
 End Class

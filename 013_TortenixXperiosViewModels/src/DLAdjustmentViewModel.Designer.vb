@@ -386,9 +386,7 @@ Partial Public Class DLAdjustmentViewModel
                 Return m_Debtor_DebtorLK
             End If
             If m_Debtor_DebtorLK Is Nothing OrElse m_Debtor_DebtorLK.ID <> Debtor Then
-                Task.Run(Async Function()
-                             Await DebtorLoader.Load(Me.Debtor, Me.LoggedInDataProxy, AddressOf LoadDebtorLKAsync, AddressOf ClearDebtorLK)
-                         End Function)
+                Task.Run(AddressOf PopulateDebtor_DebtorLookupAsync)
             End If
 
             Return m_Debtor_DebtorLK

@@ -8,7 +8,7 @@ Partial Public Class DLAdjustmentViewModel
         Get
             ' The list is ordered by display text, not by enum value, so a position in the list
             ' does not match the numeric value.
-            Return GetEnumList(Of DLAdjustmentModel.SourceTypeEnum).OrderBy(Function(x) x.Value)
+            Return CoreFunctions.GetEnumList(Of DLAdjustmentModel.SourceTypeEnum).OrderBy(Function(x) x.Value)
         End Get
     End Property
 

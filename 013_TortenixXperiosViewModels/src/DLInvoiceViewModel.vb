@@ -16,7 +16,7 @@ Partial Public Class DLInvoiceViewModel
     ''' </summary>
     Public ReadOnly Property InvoiceTypeEnums As IEnumerable(Of KeyValuePair(Of DLInvoiceModel.InvoiceTypeEnum, String))
         Get
-            Dim lEnums = GetEnumList(Of DLInvoiceModel.InvoiceTypeEnum)()
+            Dim lEnums = CoreFunctions.GetEnumList(Of DLInvoiceModel.InvoiceTypeEnum)()
             ' Sorted by display text, not enum value, so list order follows the names.
             Return lEnums.OrderBy(Function(x) x.Value)
         End Get

@@ -215,7 +215,7 @@ Partial Public Class EventDelegateViewModel
             Return Result
         End Get
     End Property
-    Public Overrides Property DepositBursary1Amt As Decimal
+    Public Property DepositBursary1Amt As Decimal
         Set(value As Decimal)
             If ItemModel Is Nothing Then Exit Property
             Dim oldVal As Decimal = ItemModel.DepositBursary1Amt
@@ -241,7 +241,7 @@ Partial Public Class EventDelegateViewModel
             End If
         End Get
     End Property
-    Public Overrides ReadOnly Property DepositBursary1Amt_Label As String
+    Public ReadOnly Property DepositBursary1Amt_Label As String
         Get
             Dim Result As String = ""
             If UserGetLabelDsc("DepositBursary1Amt", Result) = False Then
@@ -250,7 +250,7 @@ Partial Public Class EventDelegateViewModel
             Return Result
         End Get
     End Property
-    Public Overrides ReadOnly Property DepositBursary1Amt_Visible As Boolean
+    Public ReadOnly Property DepositBursary1Amt_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("DepositBursary1Amt")
                 Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
@@ -270,7 +270,7 @@ Partial Public Class EventDelegateViewModel
             End Select
         End Get
     End Property
-    Public Overrides ReadOnly Property DepositBursary1Amt_ToolTip As String
+    Public ReadOnly Property DepositBursary1Amt_ToolTip As String
         Get
             Dim Result As String = UserDefinedToolTip("DepositBursary1Amt")
             If Result = "" Then
@@ -291,7 +291,7 @@ Partial Public Class EventDelegateViewModel
             Return Result
         End Get
     End Property
-    Public Overrides Property DepositBursary2Amt As Decimal
+    Public Property DepositBursary2Amt As Decimal
         Set(value As Decimal)
             If ItemModel Is Nothing Then Exit Property
             Dim oldVal As Decimal = ItemModel.DepositBursary2Amt
@@ -317,7 +317,7 @@ Partial Public Class EventDelegateViewModel
             End If
         End Get
     End Property
-    Public Overrides ReadOnly Property DepositBursary2Amt_Label As String
+    Public ReadOnly Property DepositBursary2Amt_Label As String
         Get
             Dim Result As String = ""
             If UserGetLabelDsc("DepositBursary2Amt", Result) = False Then
@@ -326,7 +326,7 @@ Partial Public Class EventDelegateViewModel
             Return Result
         End Get
     End Property
-    Public Overrides ReadOnly Property DepositBursary2Amt_Visible As Boolean
+    Public ReadOnly Property DepositBursary2Amt_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("DepositBursary2Amt")
                 Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
@@ -346,7 +346,7 @@ Partial Public Class EventDelegateViewModel
             End Select
         End Get
     End Property
-    Public Overrides ReadOnly Property DepositBursary2Amt_ToolTip As String
+    Public ReadOnly Property DepositBursary2Amt_ToolTip As String
         Get
             Dim Result As String = UserDefinedToolTip("DepositBursary2Amt")
             If Result = "" Then
@@ -367,7 +367,7 @@ Partial Public Class EventDelegateViewModel
             Return Result
         End Get
     End Property
-    Public Overrides Property DepositDiscountCodeAmt As Decimal
+    Public Property DepositDiscountCodeAmt As Decimal
         Set(value As Decimal)
             If ItemModel Is Nothing Then Exit Property
             Dim oldVal As Decimal = ItemModel.DepositDiscountCodeAmt
@@ -393,7 +393,7 @@ Partial Public Class EventDelegateViewModel
             End If
         End Get
     End Property
-    Public Overrides ReadOnly Property DepositDiscountCodeAmt_Label As String
+    Public ReadOnly Property DepositDiscountCodeAmt_Label As String
         Get
             Dim Result As String = ""
             If UserGetLabelDsc("DepositDiscountCodeAmt", Result) = False Then
@@ -402,7 +402,7 @@ Partial Public Class EventDelegateViewModel
             Return Result
         End Get
     End Property
-    Public Overrides ReadOnly Property DepositDiscountCodeAmt_Visible As Boolean
+    Public ReadOnly Property DepositDiscountCodeAmt_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("DepositDiscountCodeAmt")
                 Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
@@ -422,7 +422,7 @@ Partial Public Class EventDelegateViewModel
             End Select
         End Get
     End Property
-    Public Overrides ReadOnly Property DepositDiscountCodeAmt_ToolTip As String
+    Public ReadOnly Property DepositDiscountCodeAmt_ToolTip As String
         Get
             Dim Result As String = UserDefinedToolTip("DepositDiscountCodeAmt")
             If Result = "" Then
@@ -443,7 +443,7 @@ Partial Public Class EventDelegateViewModel
             Return Result
         End Get
     End Property
-    Public Overrides Property DepositGoodsValue As Decimal
+    Public Property DepositGoodsValue As Decimal
         Set(value As Decimal)
             If ItemModel Is Nothing Then Exit Property
             Dim oldVal As Decimal = ItemModel.DepositGoodsValue
@@ -469,7 +469,7 @@ Partial Public Class EventDelegateViewModel
             End If
         End Get
     End Property
-    Public Overrides ReadOnly Property DepositGoodsValue_Label As String
+    Public ReadOnly Property DepositGoodsValue_Label As String
         Get
             Dim Result As String = ""
             If UserGetLabelDsc("DepositGoodsValue", Result) = False Then
@@ -478,7 +478,7 @@ Partial Public Class EventDelegateViewModel
             Return Result
         End Get
     End Property
-    Public Overrides ReadOnly Property DepositGoodsValue_Visible As Boolean
+    Public ReadOnly Property DepositGoodsValue_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("DepositGoodsValue")
                 Case Tortenix.Core.ViewModels.TortenixCoreEnums.CheckVisibilityEnum.Hidden
@@ -498,7 +498,7 @@ Partial Public Class EventDelegateViewModel
             End Select
         End Get
     End Property
-    Public Overrides ReadOnly Property DepositGoodsValue_ToolTip As String
+    Public ReadOnly Property DepositGoodsValue_ToolTip As String
         Get
             Dim Result As String = UserDefinedToolTip("DepositGoodsValue")
             If Result = "" Then
@@ -623,7 +623,7 @@ Partial Public Class EventDelegateViewModel
             Return Result
         End Get
     End Property
-    Public Overrides Property DepositVATValue As Decimal
+    Public Property DepositVATValue As Decimal
         Set(value As Decimal)
             If ItemModel Is Nothing Then Exit Property
             Dim oldVal As Decimal = ItemModel.DepositVATValue
@@ -650,7 +650,7 @@ Partial Public Class EventDelegateViewModel
             End If
         End Get
     End Property
-    Public Overrides ReadOnly Property DepositVATValue_Label As String
+    Public ReadOnly Property DepositVATValue_Label As String
         Get
             Dim Result As String = ""
             ' A user-supplied label first, otherwise the language string with "Deposit VATValue"

@@ -8,7 +8,7 @@ Partial Public Class EventDelegateViewModel
   ''' Gets the DepositVATValue Visibility
   ''' </summary>
   ''' <value>Boolean value</value>
-  Public Overrides ReadOnly Property DepositVATValue_Visible As Boolean
+  Public ReadOnly Property DepositVATValue_Visible As Boolean
     Get
       ' An explicit True or False from UserCodeCheckVisibility overrides the default rule. Under
       ' the default rule, search view hides a zero value, for example 0 hidden and 12.50 shown,
@@ -39,7 +39,7 @@ Partial Public Class EventDelegateViewModel
   ''' Gets the DepositVATValue ToolTip Value
   ''' </summary>
   ''' <value>String value</value>
-  Public Overrides ReadOnly Property DepositVATValue_ToolTip As String
+  Public ReadOnly Property DepositVATValue_ToolTip As String
     Get
       Dim rVal As String = UserDefinedToolTip("DepositVATValue")
       ' VB compares Nothing as equal to "", so this line turns a missing tooltip into an empty

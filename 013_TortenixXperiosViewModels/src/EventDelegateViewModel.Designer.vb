@@ -7,7 +7,7 @@ Partial Public Class EventDelegateViewModel
 
 #Region "overrides"
 
-    Public Overrides Async Function GetItemAsync(ID As Integer, IncludeDependantsMask As UInteger) As Task(Of ServerReplyContext)
+    Public Overrides Async Function GetItemAsync(ID As Guid, Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
         Me.IncludeDependantsMask = IncludeDependantsMask
 
         If Not Await UpdateRequiredAsync() Then
@@ -42,9 +42,9 @@ Partial Public Class EventDelegateViewModel
         Return src.ToServerReplyContext()
     End Function
 
-    Public Overrides Function BeforeGetItem() As ServerReplyContext
-        Return MyBase.BeforeGetItem()
-    End Function
+    Public Overrides Sub BeforeGetItem()
+        MyBase.BeforeGetItem()
+    End Sub
 
     Public Overrides Async Function AfterGetItemAsync() As Task(Of ServerReplyContext)
         Return Await Task.FromResult(New ServerReplyContext())
@@ -55,7 +55,7 @@ Partial Public Class EventDelegateViewModel
     End Function
 
 
-    Public Overrides Async Function UpdateItemModelAsync() As Task(Of ServerReplyContext)
+    Public Overrides Async Function SaveDataAsync() As Task(Of ServerReplyContext)
         Dim src As ServerReplyContext = Await BeforeUpdateUserCodeAsync()
 
         If src.Success Then
@@ -77,28 +77,36 @@ Partial Public Class EventDelegateViewModel
 
     End Function
 
-    Public Overrides Function GetDataDependencyMask() As UInteger
-        Dim Mask As UInteger = MyBase.GetDataDependencyMask()
-
-        Mask = Mask Or DataDependencyMask.Enterprise
-        Mask = Mask Or DataDependencyMask.TicketRate
-        Mask = Mask Or DataDependencyMask.TicketStatus
-
-        Return Mask
-    End Function
-
 
 
 
 #End Region
 
-    Public Overrides Async Function EnsureInvoiceTransID_DLInvoiceLKLoadedAsync() As Task
-        Await MyBase.EnsureInvoiceTransID_DLInvoiceLKLoadedAsync()
-    End Function
-
 
     Public Overridable Async Function EnsurePupilID_PupilLKLoadedAsync() As Task
-        Await MyBase.EnsurePupilID_PupilLKLoadedAsync()
+        ' Loads the pupil lookup as the other activity view models do; a lookup already held for this PupilID is kept.
+        If PupilID Is Nothing Then Exit Function
+        If Me.m_PupilID_PupilLK IsNot Nothing AndAlso Me.m_PupilID_PupilLK.ID = Me.PupilID.Value Then Exit Function
+        Dim oResponse As ServerLKModelReplyContext(Of LKPupilModel) = Await New PupilProxy(Me.UseMaster, False).PupilLookupItemAsync(Me.PupilID.Value)
+        If Not oResponse.Success Then
+            Call BaseViewModel.DisplayErrorMessage("Lookup Pupil", oResponse.ErrorContext, Nothing)
+        Else
+            Me.m_PupilID_PupilLK = New LKPupilViewModel With {.LKPupilModel = oResponse.Model}
+            RaisePropertyChanged("PupilID_PupilLK")
+            Me.LookupPopulated("PupilID_PupilLK")
+        End If
+    End Function
+
+    ''' <summary>
+    ''' Sends the saved delegate to the sync store, as the other activity view models do: an added or
+    ''' changed record as a whole, a deleted one by its key.
+    ''' </summary>
+    Public Async Function UpdateLKDataAsync(EventDelegateProxy As EventDelegateProxy) As Task
+        If Me.ItemModel.WasAddedOrModified() Then
+            Await EventDelegateProxy.UpdateEventDelegateToSyncAsync(True, Me.ItemModel)
+        ElseIf Me.ItemModel.WasDeleted() Then
+            Await EventDelegateProxy.DeleteEventDelegateToSyncAsync(True, EventDelegate)
+        End If
     End Function
 
 

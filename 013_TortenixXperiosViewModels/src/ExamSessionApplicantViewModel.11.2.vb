@@ -10,72 +10,6 @@ Partial Public Class ExamSessionApplicantViewModel
 
 #End Region
 #Region "Booker_ArchivedDate Property"
-    <VSEditor("tblContact", "ArchivedDate")>
-    Public ReadOnly Property Booker_ArchivedDate As Date?
-        Get
-            ' In design mode a fixed sample value is returned, so a designer can render the
-            ' field without loading a contact.
-            If Bootstrapper.IsDesignMode = True Then
-                ' This is a design-time sample only. It does not come from the booker contact.
-                Return CDate("01-Jan-2000")
-            End If
-            ' This is Nothing when there is no booker contact or when the contact has no
-            ' archived date. The _Formatted and _Visible members rely on that Nothing to show
-            ' a blank or to hide the field.
-            Return Booker_ContactLK?.ArchivedDate
-        End Get
-    End Property
-
-    Public ReadOnly Property Booker_ArchivedDate_Formatted() As String
-        Get
-            Dim ret As String = ""
-            If UserGetFormattedValue(MemberNames.Booker_ArchivedDate, ret) = False Then
-                If Booker_ArchivedDate.HasValue Then
-                    ' The month abbreviation follows CurrentUICulture, not CurrentCulture. For
-                    ' example, 5 March 2024 shows as "05-Mar-24" under an English UI culture.
-                    ' Nothing is written when the date is empty, so the result stays "".
-                    ret = String.Format(System.Threading.Thread.CurrentThread.CurrentUICulture, "{0:dd-MMM-yy}", Booker_ArchivedDate)
-                End If
-            End If
-            Return ret
-        End Get
-    End Property
-
-    Public ReadOnly Property Booker_ArchivedDate_Label() As String
-        Get
-            Dim dsc As String = ""
-            If UserGetLabelDsc(MemberNames.Booker_ArchivedDate, dsc) = False Then
-                dsc = XperiosLanguage.GetLanguageString("ArchivedDate", "Archived Date")
-            End If
-            Return dsc
-        End Get
-    End Property
-
-    Public ReadOnly Property Booker_ArchivedDate_Visible() As Boolean
-        Get
-            Select Case UserCodeCheckVisibility(MemberNames.Booker_ArchivedDate)
-                Case CheckVisibilityEnum.No
-                    Return False
-                Case CheckVisibilityEnum.Yes
-                    Return True
-                Case CheckVisibilityEnum.Default
-                    Select Case ViewMode
-                        Case ViewModeEnum.View
-
-                            ' Only a missing date hides the field, and only in View mode. In
-                            ' every other mode the field stays visible even when empty so it
-                            ' can be shown as a blank.
-                            If Booker_ArchivedDate Is Nothing Then
-                                Return False
-                            End If
-                    End Select
-                    ' This is reached for every mode except View, and for View when a date is
-                    ' present.
-                    Return True
-            End Select
-            Return False
-        End Get
-    End Property
 #End Region
 #Region "Booker_AnonymisedDate Property"
 
@@ -159,7 +93,7 @@ Partial Public Class ExamSessionApplicantViewModel
     Public ReadOnly Property Debtor_AccountNo_Label() As String
         Get
             Dim dsc As String = ""
-            If UserGetLabelDsc(MemberNames.Debtor_AccountNo, dsc) = False Then
+            If UserGetLabelDsc("Debtor_AccountNo", dsc) = False Then
                 ' This uses the same language key and fallback text as Booker_AccountNo_Label.
                 ' Changing the key here changes only the debtor's label.
                 dsc = XperiosLanguage.GetLanguageString("AccountNo", "Account No")
@@ -170,7 +104,7 @@ Partial Public Class ExamSessionApplicantViewModel
 
     Public ReadOnly Property Debtor_AccountNo_Visible() As Boolean
         Get
-            Select Case UserCodeCheckVisibility(MemberNames.Debtor_AccountNo)
+            Select Case UserCodeCheckVisibility("Debtor_AccountNo")
                 Case CheckVisibilityEnum.No
                     Return False
                 Case CheckVisibilityEnum.Yes
@@ -214,7 +148,7 @@ Partial Public Class ExamSessionApplicantViewModel
             Dim ret As String = ""
             ' An override from UserGetFormattedValue takes precedence over the built-in code
             ' mapping. When it returns True, its text is used even if the status is Nothing.
-            If UserGetFormattedValue(MemberNames.Debtor_DebtorStatus, ret) = False Then
+            If UserGetFormattedValue("Debtor_DebtorStatus", ret) = False Then
                 If Debtor_DebtorStatus Is Nothing Then
                     ' Without a status there is nothing to map, so the text is blank rather
                     ' than one of the three code words.
@@ -244,7 +178,7 @@ Partial Public Class ExamSessionApplicantViewModel
     Public ReadOnly Property Debtor_DebtorStatus_Label() As String
         Get
             Dim dsc As String = ""
-            If UserGetLabelDsc(MemberNames.Debtor_DebtorStatus, dsc) = False Then
+            If UserGetLabelDsc("Debtor_DebtorStatus", dsc) = False Then
                 dsc = XperiosLanguage.GetLanguageString("DebtorStatus", "Debtor Status")
             End If
             Return dsc
@@ -253,7 +187,7 @@ Partial Public Class ExamSessionApplicantViewModel
 
     Public ReadOnly Property Debtor_DebtorStatus_Visible() As Boolean
         Get
-            Select Case UserCodeCheckVisibility(MemberNames.Debtor_DebtorStatus)
+            Select Case UserCodeCheckVisibility("Debtor_DebtorStatus")
                 Case CheckVisibilityEnum.No
                     Return False
                 Case CheckVisibilityEnum.Yes
@@ -282,7 +216,7 @@ Partial Public Class ExamSessionApplicantViewModel
     ''' </summary>
     Public ReadOnly Property Debtor_DebtorStatus_Closed_Visible() As Boolean
         Get
-            Select Case UserCodeCheckVisibility(MemberNames.Debtor_DebtorStatus_Closed)
+            Select Case UserCodeCheckVisibility("Debtor_DebtorStatus_Closed")
                 Case CheckVisibilityEnum.No
                     Return False
                 Case CheckVisibilityEnum.Yes
@@ -297,7 +231,7 @@ Partial Public Class ExamSessionApplicantViewModel
 
     Public ReadOnly Property Debtor_DebtorStatus_Held_Visible() As Boolean
         Get
-            Select Case UserCodeCheckVisibility(MemberNames.Debtor_DebtorStatus_Held)
+            Select Case UserCodeCheckVisibility("Debtor_DebtorStatus_Held")
                 Case CheckVisibilityEnum.No
                     Return False
                 Case CheckVisibilityEnum.Yes
@@ -311,7 +245,7 @@ Partial Public Class ExamSessionApplicantViewModel
 
     Public ReadOnly Property Debtor_DebtorStatus_Normal_Visible() As Boolean
         Get
-            Select Case UserCodeCheckVisibility(MemberNames.Debtor_DebtorStatus_Normal)
+            Select Case UserCodeCheckVisibility("Debtor_DebtorStatus_Normal")
                 Case CheckVisibilityEnum.No
                     Return False
                 Case CheckVisibilityEnum.Yes

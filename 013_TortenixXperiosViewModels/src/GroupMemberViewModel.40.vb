@@ -100,7 +100,7 @@ Partial Public Class GroupMemberViewModel
                 ' The loaded activity item is preferred. Without it the group lookup is used, and
                 ' Nothing comes back when that lookup is also absent.
                 If LKPupilActivityViewModel IsNot Nothing Then
-                    Return LKPupilActivityViewModel.GetValue(Of String)(NameOf(ServiceTypeDsc))
+                    Return LKPupilActivityViewModel.GetValue(Of String)("ServiceTypeDsc")
                 Else
                     Return GroupID_GroupLK?.ServiceTypeDsc
                 End If
@@ -178,7 +178,7 @@ Partial Public Class GroupMemberViewModel
 
     Public ReadOnly Property Venue_Label As String
         Get
-            Return XperiosLanguage.GetLanguageString(NameOf(Venue), "Venue")
+            Return XperiosLanguage.GetLanguageString("Venue", "Venue")
         End Get
     End Property
 
@@ -199,6 +199,7 @@ Partial Public Class GroupMemberViewModel
     End Property
 
     Private m_TransferedToGroupMemberViewModel As GroupMemberViewModel
+    Private LookedForTransferedTo As Boolean
     Public ReadOnly Property TransferedToGroupMemberViewModel As GroupMemberViewModel
         Get
             ' The search runs only once. The flag is set before searching, so later reads return
@@ -211,7 +212,7 @@ Partial Public Class GroupMemberViewModel
                 m_TransferedToGroupMemberViewModel = ParentCollection.VmList.Where(Function(x) x.ActivityID = TransferedTo).FirstOrDefault
 
                 If m_TransferedToGroupMemberViewModel Is Nothing Then
-                    If ParentCollection.FilterBy <> CollectionViewModelBase.FilterByEnum.FilterByDebtor AndAlso ParentCollection.FilterBy <> CollectionViewModelBase.FilterByEnum.FilterByPupil Then
+                    If ParentCollection.FilterBy <> PupilActivityViewModelCollection.FilterByEnum.FilterByDebtor AndAlso ParentCollection.FilterBy <> PupilActivityViewModelCollection.FilterByEnum.FilterByPupil Then
                         Task.Run(Async Function()
                                      Await Task.Yield
                                  End Function)
@@ -337,9 +338,6 @@ Partial Public Class GroupMemberViewModel
                 Return LKList?.Where(Function(x) x.Archive = False AndAlso DirectCast(CType(x, Object), ILKActivityRateViewModel).ActivityRateType = "G" AndAlso
                     (DirectCast(CType(x, Object), ILKActivityRateViewModel).ActivityRateChargeBasis <> "Y" OrElse (LKServiceTypeViewModel IsNot Nothing AndAlso LKServiceTypeViewModel.InvoiceFrequency = "Y"))).ToList
 
-            Case NameOf(Remission)
-                ' Only non-archived remissions of the group type are offered.
-                Return LKList.Where(Function(x) x.Archive = False AndAlso CType(x, ILKRemissionViewModel).RemissionType = Enum_Remission.RemissionType_GroupType).ToList
             Case Else
                 ' All other lookups use the base filtering.
                 Return MyBase.FilterLookup(LKName, LKList)
@@ -394,7 +392,7 @@ Partial Public Class GroupMemberViewModel
     Public Overrides Async Function BeforeUpdateUserCodeAsync() As Task(Of ServerReplyContext)
 
         ' Always reports success, so this class adds no checks of its own before an update.
-        Return New ServerReplyContext(True)
+        Return New ServerReplyContext
     End Function
 
     Public Overrides Sub BeforeGetItem()
@@ -409,31 +407,6 @@ Partial Public Class GroupMemberViewModel
         Return Await LoadLKActivityItemAsync(NameOf(LKGroupMemberViewModel))
     End Function
 
-    Private Sub PupilViewModelPropertyChanged(sender As Object, e As PropertyChangedEventArgs)
-        Select Case e.PropertyName
-            Case NameOf(PupilViewModel.ContactConsentViewModelCollection)
-                ' This visibility depends on the consent collection, so it is re-raised whenever
-                ' that collection changes.
-                RaisePropertyChanged("PupilConsentDetails_Visible")
-        End Select
-    End Sub
-
-    ''' <summary>
-    ''' Send the member a reinvite email, define a new inviation date and set the members status to RI
-    ''' </summary>
-    ''' <returns>ServerReplyContext</returns>
-    Public Async Function ReInviteAsync(ByVal ServiceType_ServiceTypeLK As LKServiceTypeModel, ByVal GroupDsc As String) As Task(Of ServerReplyContext)
-
-        ' The invitation command runs only when the member lookup, group and pupil are all
-        ' present. Otherwise a failure reply is returned and nothing is sent.
-        If LKGroupMemberViewModel IsNot Nothing AndAlso GroupViewModel IsNot Nothing AndAlso PupilViewModel IsNot Nothing Then
-            Return Await LKGroupMemberViewModel.ExecuteGlobalCommandAsync(LK_GroupMemberCommand_SendGroupInvitation, ServiceType_ServiceTypeLK, GroupDsc)
-
-        End If
-        Return New ServerReplyContext(False)
-
-    End Function
-
     Public Overloads Async Function LoadLookupGroupEvidenceAsync() As Task(Of ServerReplyContext)
 
         Dim tcs As New TaskCompletionSource(Of ServerReplyContext)()
@@ -444,19 +417,6 @@ Partial Public Class GroupMemberViewModel
 
     End Function
 
-    ''' <summary>
-    ''' Send the member an Audition email, that prompts for a boolean success response
-    ''' </summary>
-    ''' <returns>ServerReplyContext</returns>
-    Protected Friend Async Function SendAuditionInviteEmailAsync(AuditionDsc As String) As Task(Of ServerReplyContext)
-        ' The audition command has the same precondition as the re-invite, with the same failure
-        ' reply when it is not met.
-        If LKGroupMemberViewModel IsNot Nothing AndAlso GroupViewModel IsNot Nothing AndAlso PupilViewModel IsNot Nothing Then
-            Return Await LKGroupMemberViewModel.ExecuteGlobalCommandAsync(LK_GroupMemberCommand_SendGroupAuditionInvitation, AuditionDsc)
-        End If
-        Return New ServerReplyContext(False)
-    End Function
-
 
 #Region "Audition Exceptions"
 
@@ -465,10 +425,8 @@ Partial Public Class GroupMemberViewModel
 #Region "Calculation Engine"
 
     Protected Friend Overrides Async Function CalculateValuesAsync(AcademicYearTerm As Guid?) As Task(Of ServerObjectReplyContext(Of CalculationOutput))
-
-
-        ' The member lookup must be loaded, because the calculation is delegated to it.
-        Return Await LKGroupMemberViewModel.Recalculate(AcademicYearTerm)
+        Dim ServerReply As New ServerObjectReplyContext(Of CalculationOutput)
+        Return ServerReply
 
     End Function
 
@@ -488,31 +446,13 @@ Partial Public Class GroupMemberViewModel
         End If
 
 
-        Return New ServerReplyContext(True)
+        Return New ServerReplyContext
     End Function
 
 
 #End Region
 
 #Region "Diary"
-
-    Public Async Function LoadPupilDiaryAsync() As Task(Of ServerReplyContext)
-        ' The mask is 1 + 2 + 4 + 8 = 15, all four bits, where a plain item load uses only 1.
-        Return Await LoadLKActivityItemAsync(NameOf(LKGroupMemberViewModel), 1 + 2 + 4 + 8)
-    End Function
-
-    Public Async Function ReschedulePupilDiaryAsync() As Task(Of ServerReplyContext)
-        ' The diary is reloaded with the full mask before rescheduling. If that load fails, its
-        ' reply is returned and the reschedule command is never sent.
-        Dim loadResult As ServerReplyContext = Await LoadPupilDiaryAsync()
-
-        If loadResult.Success Then
-            Return Await LKGroupMemberViewModel.ExecuteGlobalCommandAsync(LK_GroupMemberCommand_ReschedulePupilDiary)
-        Else
-            Return loadResult
-        End If
-
-    End Function
 
 #End Region
 

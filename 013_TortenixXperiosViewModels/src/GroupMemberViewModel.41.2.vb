@@ -59,7 +59,7 @@ Partial Public Class GroupMemberViewModel
                     ' The getter does not wait for this task. While the load runs it returns
                     ' the old lookup or Nothing, and until m_PupilID_PupilLK matches PupilID
                     ' every read starts another load.
-                    System.Threading.Tasks.Task.Run(Async Function() Await PupilID_PupilLKAsync(False))
+                    System.Threading.Tasks.Task.Run(Function() EnsurePupilID_PupilLKLoadedAsync())
                 End If
             Else
                 ' Clearing PupilID also drops the cached lookup, so an empty ID never returns

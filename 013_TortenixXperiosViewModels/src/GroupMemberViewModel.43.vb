@@ -31,9 +31,18 @@ Public Partial Class GroupMemberViewModel
     End Function
 
 
-    Public Overrides Async Function EnsurePupilID_PupilLKLoadedAsync() As System.Threading.Tasks.Task
-        'just call the base version
-        Await MyBase.EnsurePupilID_PupilLKLoadedAsync
+    Public Async Function EnsurePupilID_PupilLKLoadedAsync() As System.Threading.Tasks.Task
+        ' Loads the pupil lookup as the other activity view models do; a lookup already held for this PupilID is kept.
+        If PupilID Is Nothing Then Exit Function
+        If Me.m_PupilID_PupilLK IsNot Nothing AndAlso Me.m_PupilID_PupilLK.ID = Me.PupilID.Value Then Exit Function
+        Dim oResponse As ServerLKModelReplyContext(Of LKPupilModel) = Await New Tortenix.Xperios.DataProxy.PupilProxy(Me.UseMaster, False).PupilLookupItemAsync(Me.PupilID.Value)
+        If Not oResponse.Success Then
+            Call BaseViewModel.DisplayErrorMessage("Lookup Pupil", oResponse.ErrorContext, Nothing)
+        Else
+            Me.m_PupilID_PupilLK = New LKPupilViewModel With {.LKPupilModel = oResponse.Model}
+            RaisePropertyChanged("PupilID_PupilLK")
+            Me.LookupPopulated("PupilID_PupilLK")
+        End If
     End Function
 
     Public Async Function EnsureTransferedToGroupMemberViewModelLoadedAsync() As System.Threading.Tasks.Task

@@ -14,7 +14,7 @@ Public Class LKAcademicYearTermViewModelCollection
             If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then  'is guid value pick from list'
                 ' A 36-character filter with a hyphen at position 8 is taken as an exact term ID,
                 ' so this match ignores the archive setting and the take limit.
-                Return VMLK.Where(Function(x) x.AcademicYearTermID.ToString = LKFilter)
+                Return VMLK.Where(Function(x) x.ID.ToString = LKFilter)
             End If
             'filtered logic by predicate text'
             Try
@@ -72,7 +72,7 @@ Public Class LKAcademicYearTermViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        VMLK.Where(Function(x) x.AcademicYearTermID = ID).FirstOrDefault.LookupChanged("")
+        VMLK.Where(Function(x) x.ID = ID).FirstOrDefault.LookupChanged("")
 
     End Sub
 

@@ -10,7 +10,7 @@ Public Class LKAcademicYearViewModelCollection : Inherits LKBaseViewModelCollect
             ' A 36-character filter with a dash at position 8 is taken as a record ID and matched
             ' exactly, skipping the archive filter and the take limit.
             If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
-                Return VMLK.Where(Function(x) x.UniqueIdentifier.ToString = LKFilter)
+                Return VMLK.Where(Function(x) x.ID.ToString = LKFilter)
             Else
                 Try
                     If VMLK Is Nothing Then Return Nothing
@@ -23,13 +23,13 @@ Public Class LKAcademicYearViewModelCollection : Inherits LKBaseViewModelCollect
                         If XperiosViewModel.IncludeArchive Then
                             Return filteredCollection.Take(XperiosViewModel.LookupTakeNo)
                         Else
-                            Return filteredCollection.Where(Function(x) x.IsArchived = False).Take(XperiosViewModel.LookupTakeNo)
+                            Return filteredCollection.Where(Function(x) x.Archive = False).Take(XperiosViewModel.LookupTakeNo)
                         End If
                     Else
                         If XperiosViewModel.IncludeArchive Then
                             Return VMLK.Where(Function(x) x.AcademicYearDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(XperiosViewModel.LookupTakeNo)
                         Else
-                            Return VMLK.Where(Function(x) x.AcademicYearDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso Not x.IsArchived).Take(XperiosViewModel.LookupTakeNo)
+                            Return VMLK.Where(Function(x) x.AcademicYearDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso Not x.Archive).Take(XperiosViewModel.LookupTakeNo)
                         End If
                     End If
 
@@ -65,7 +65,7 @@ Public Class LKAcademicYearViewModelCollection : Inherits LKBaseViewModelCollect
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        VMLK.Where(Function(x) x.UniqueIdentifier = ID).FirstOrDefault.LookupChanged()
+        VMLK.Where(Function(x) x.ID = ID).FirstOrDefault.LookupChanged()
     End Sub
 
     Public Overrides Function GetFilteredLKList() As IEnumerable(Of LKBaseViewModel)

@@ -82,7 +82,7 @@ Public Class LKActivityPlanViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        VMLK.Where(Function(x) (x.LKId = ID)).FirstOrDefault().LookupChanged("")
+        VMLK.Where(Function(x) (x.ID = ID)).FirstOrDefault().LookupChanged("")
     End Sub
 
     Public Overrides Sub FilterChanged()

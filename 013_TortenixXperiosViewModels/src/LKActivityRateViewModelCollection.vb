@@ -17,7 +17,7 @@ Public Class LKActivityRateViewModelCollection
             ' matches one rate by ID. This happens before the archive filter and the size cap.
             ' Guid.ToString gives lower-case text, so an upper-case GUID typed in finds nothing.
             If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
-                Return VMLK.Where(Function(x) x.GUID.ToString() = LKFilter)
+                Return VMLK.Where(Function(x) x.ID.ToString() = LKFilter)
             End If
             Try
                 If VMLK Is Nothing Then
@@ -31,7 +31,7 @@ Public Class LKActivityRateViewModelCollection
                         ' rates never take up result slots.
                         Return L.Take(LookupTakeNo)
                     Else
-                        Return L.Where(Function(x) x.Archived = False).Take(LookupTakeNo)
+                        Return L.Where(Function(x) x.Archive = False).Take(LookupTakeNo)
                     End If
 
                 Else
@@ -40,7 +40,7 @@ Public Class LKActivityRateViewModelCollection
                     Else
                         ' Without archived rates, the filter text may match either the description
                         ' or the account code, ignoring case.
-                        Return VMLK.Where(Function(x) (x.ActivityRateDsc.ToLower.StartsWith(LKFilter.ToLower) OrElse x.AccountCode.ToLower.StartsWith(LKFilter.ToLower)) AndAlso x.Archived = False).Take(LookupTakeNo)
+                        Return VMLK.Where(Function(x) (x.ActivityRateDsc.ToLower.StartsWith(LKFilter.ToLower) OrElse x.AccountCode.ToLower.StartsWith(LKFilter.ToLower)) AndAlso x.Archive = False).Take(LookupTakeNo)
                     End If
 
                 End If
@@ -77,7 +77,7 @@ Public Class LKActivityRateViewModelCollection
 
     Public Overrides Sub RefreshModifiedItem(ByVal ID As Guid)
         ' The ID must belong to a rate in VMLK.
-        VMLK.FirstOrDefault(Function(x) x.GUID = ID).LookupChanged()
+        VMLK.FirstOrDefault(Function(x) x.ID = ID).LookupChanged()
     End Sub
 
     Public Sub New()

@@ -29,13 +29,13 @@ Public Class LKAdvertViewModelCollection
                         If XperiosViewModel.IncludeArchive Then
                             Return VMLK.Where(Function(x) x.AdvertDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(XperiosViewModel.LookupTakeNo)
                         Else
-                            Return VMLK.Where(Function(x) (Not x.Archived) AndAlso x.AdvertDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(XperiosViewModel.LookupTakeNo)
+                            Return VMLK.Where(Function(x) (Not x.Archive) AndAlso x.AdvertDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(XperiosViewModel.LookupTakeNo)
                         End If
                     Else
                         If (XperiosViewModel.IncludeArchive) Then
                             Return _filteredSupplier.Take(XperiosViewModel.LookupTakeNo)
                         Else
-                            Return _filteredSupplier.Where(Function(x) Not (x.Archived)).Take(XperiosViewModel.LookupTakeNo)
+                            Return _filteredSupplier.Where(Function(x) Not (x.Archive)).Take(XperiosViewModel.LookupTakeNo)
                         End If
                     End If
                 Catch ex As Exception

@@ -120,7 +120,7 @@ Public Class LKAssessmentViewModelCollection
         If Index = -1 Then
             ' Index -1 picks the first filtered item marked Selected, or Nothing when none is
             ' marked.
-            Await Me.SetCurrentLKViewModelAsync(VMFilteredLK.FirstOrDefault(Function(x) x.Selected))
+            Await Me.SetCurrentLKViewModelAsync(VMFilteredLK.FirstOrDefault(Function(x) x.ShowItem))
         Else
             ' Index counts positions in the filtered, limited sequence, not in VMLK.
             Await Me.SetCurrentLKViewModelAsync(VMFilteredLK(Index))

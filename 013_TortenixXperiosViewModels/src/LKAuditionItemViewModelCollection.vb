@@ -50,7 +50,7 @@ Public Class LKAuditionItemViewModelCollection
                     If XperiosViewModel.IncludeArchive Then
                         Return VMLK.Take(XperiosViewModel.LookupTakeNo)
                     Else
-                        Return VMLK.Where(Function(item) Not item.LKAuditionItemModel.Archived).Take(XperiosViewModel.LookupTakeNo)
+                        Return VMLK.Where(Function(item) Not item.LKAuditionItemModel.Archive).Take(XperiosViewModel.LookupTakeNo)
                     End If
                 End If
             Catch ex As Exception

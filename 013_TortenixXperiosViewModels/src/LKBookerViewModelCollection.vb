@@ -22,7 +22,7 @@ Public Class LKBookerViewModelCollection
                         If XperiosViewModel.IncludeArchive Then
                             Return (From i In VMLK Take XperiosViewModel.LookupTakeNo)
                         Else
-                            Return (From i In VMLK Where i.LKBookerModel.NotArchived = True Take XperiosViewModel.LookupTakeNo)
+                            Return (From i In VMLK Where Not i.LKBookerModel.Archive = True Take XperiosViewModel.LookupTakeNo)
                         End If
 
                     End If

@@ -49,7 +49,7 @@ Public Class LKCardTransactionViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        VMLK.Where(Function(x) x.LKID = ID).FirstOrDefault.LookupChanged
+        VMLK.Where(Function(x) x.ID = ID).FirstOrDefault.LookupChanged
     End Sub
 
     Public Overrides Sub FilterChanged()

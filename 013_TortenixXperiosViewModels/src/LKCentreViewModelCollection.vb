@@ -33,14 +33,14 @@ Public Class LKCentreViewModelCollection
 					If cachedResult IsNot Nothing Then
 						If XperiosViewModel.IncludeArchive Then Return cachedResult.Take(XperiosViewModel.LookupTakeNo)
 
-						Return cachedResult.Where(Function(x) Not x.IsArchived).Take(XperiosViewModel.LookupTakeNo)
+						Return cachedResult.Where(Function(x) Not x.Archive).Take(XperiosViewModel.LookupTakeNo)
 					End If
 
 					' Prefix match ignoring case, and archived entries appear only with
 					' IncludeArchive.
 					If XperiosViewModel.IncludeArchive Then Return Me.VMLK.Where(Function(x) x.ContactName.ToLower.StartsWith(LKFilter.ToLower)).Take(XperiosViewModel.LookupTakeNo)
 
-					Return Me.VMLK.Where(Function(x) Not x.IsArchived AndAlso x.ContactName.ToLower.StartsWith(LKFilter.ToLower)).Take(XperiosViewModel.LookupTakeNo)
+					Return Me.VMLK.Where(Function(x) Not x.Archive AndAlso x.ContactName.ToLower.StartsWith(LKFilter.ToLower)).Take(XperiosViewModel.LookupTakeNo)
 				Catch ex As Exception
 					Return Nothing
 				End Try

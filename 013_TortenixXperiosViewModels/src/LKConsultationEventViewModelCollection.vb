@@ -28,13 +28,13 @@ Public Class LKConsultationEventViewModelCollection
                         Else
                             ' Archived entries are removed before Take, so the limit counts
                             ' only visible entries.
-                            Return DataList.Where(Function(x) Not x.IsArchive).Take(XperiosViewModel.LookupTakeNo)
+                            Return DataList.Where(Function(x) Not x.Archive).Take(XperiosViewModel.LookupTakeNo)
                         End If
                     Else
                         If XperiosViewModel.IncludeArchive Then
                             Return VMLK.Where(Function(x) x.ConsultationEventDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(XperiosViewModel.LookupTakeNo)
                         Else
-                            Return VMLK.Where(Function(x) x.ConsultationEventDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso Not x.IsArchive).Take(XperiosViewModel.LookupTakeNo)
+                            Return VMLK.Where(Function(x) x.ConsultationEventDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso Not x.Archive).Take(XperiosViewModel.LookupTakeNo)
                         End If
                     End If
                 Catch ex As Exception
@@ -97,7 +97,7 @@ Public Class LKConsultationEventViewModelCollection
         ' -1 means the first IsDefault entry within the filtered view. If there is none, or
         ' Index is past the end, Nothing is passed.
         If Index = -1 Then
-            Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.IsDefault).FirstOrDefault)
+            Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.ShowItem).FirstOrDefault)
         Else
             Await SetCurrentLKViewModelAsync(VMFilteredLK.ElementAtOrDefault(Index))
         End If

@@ -66,7 +66,7 @@ Public Class LKContactViewModelCollection
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
         If VMLK Is Nothing Then Return
-        Dim item As LKContactViewModel = (From c As LKContactViewModel In VMLK Where c.ContactID = ID).FirstOrDefault
+        Dim item As LKContactViewModel = (From c As LKContactViewModel In VMLK Where c.ID = ID).FirstOrDefault
         If item IsNot Nothing Then
             item.LookupChanged("")
         End If

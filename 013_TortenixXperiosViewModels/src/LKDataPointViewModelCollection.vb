@@ -26,7 +26,7 @@ Public Class LKDataPointViewModelCollection
                 If Not FilteredList Is Nothing Then Return FilteredList
 
                 If XperiosViewModel.IncludeArchive = True Then Return VMLK.Take(XperiosViewModel.LookupTakeNo)
-                Return VMLK.Where(Function(c) c.LKDataPointModel.Archived = 0).Take(XperiosViewModel.LookupTakeNo)
+                Return VMLK.Where(Function(c) c.LKDataPointModel.Archive = 0).Take(XperiosViewModel.LookupTakeNo)
             Catch ex As Exception
                 Return Nothing
             End Try
@@ -101,7 +101,7 @@ Public Class LKDataPointViewModelCollection
     Public Overrides Async Function SetSelectedAsync(Index As Integer) As Task
         If Index = -1 Then
             ' -1 picks the first non-archived entry, even when archived entries are shown.
-            Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(c) c.LKDataPointModel.Archived = 0).FirstOrDefault)
+            Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(c) c.LKDataPointModel.Archive = 0).FirstOrDefault)
         Else
             Await SetCurrentLKViewModelAsync(VMFilteredLK(Index))
         End If

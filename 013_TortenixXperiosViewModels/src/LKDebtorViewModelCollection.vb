@@ -43,7 +43,7 @@ Public Class LKDebtorViewModelCollection
 					If XperiosViewModel.IncludeArchive Then
                         Return VMLK.Take(XperiosViewModel.LookupTakeNo)
                     Else
-                        Return VMLK.Where(Function(x) x.IsActive).Take(XperiosViewModel.LookupTakeNo)
+                        Return VMLK.Where(Function(x) Not x.Archive).Take(XperiosViewModel.LookupTakeNo)
                     End If
                 End If
 
@@ -153,7 +153,7 @@ Public Class LKDebtorViewModelCollection
 
 	Public Overrides Async Function SetSelectedAsync(Index As Integer) As Task
 		If Index = -1 Then
-            Await Me.SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.LKDebtorModel.Active = True).FirstOrDefault)
+            Await Me.SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) Not x.LKDebtorModel.Archive = True).FirstOrDefault)
         Else
 			Await Me.SetCurrentLKViewModelAsync(VMFilteredLK(Index))
 		End If

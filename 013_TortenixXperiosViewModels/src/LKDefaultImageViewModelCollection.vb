@@ -44,13 +44,13 @@ Public Class LKDefaultImageViewModelCollection
                             ' filter matches.
                             v = lst.Take(XperiosViewModel.LookupTakeNo)
                         Else
-                            v = lst.Where(Function(x) x.Archived = 0 OrElse x.Archived = Nothing).Take(XperiosViewModel.LookupTakeNo)
+                            v = lst.Where(Function(x) x.Archive = 0 OrElse x.Archive = Nothing).Take(XperiosViewModel.LookupTakeNo)
                         End If
                     Else
                         If XperiosViewModel.IncludeArchive Then
                             v = Me.VMLK.Where(Function(x) x.DefaultImageName.ToLower.StartsWith(LKFilter.ToLower)).Take(XperiosViewModel.LookupTakeNo)
                         Else
-                            v = Me.VMLK.Where(Function(x) (x.Archived = 0 OrElse x.Archived = Nothing) AndAlso x.DefaultImageName.ToLower.StartsWith(LKFilter.ToLower)).Take(XperiosViewModel.LookupTakeNo)
+                            v = Me.VMLK.Where(Function(x) (x.Archive = 0 OrElse x.Archive = Nothing) AndAlso x.DefaultImageName.ToLower.StartsWith(LKFilter.ToLower)).Take(XperiosViewModel.LookupTakeNo)
                         End If
                     End If
                 Catch ex As Exception

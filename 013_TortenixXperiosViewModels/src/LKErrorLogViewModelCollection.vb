@@ -32,7 +32,7 @@ Public Class LKErrorLogViewModelCollection
 
 					Return Me.VMLK.Take(XperiosViewModel.LookupTakeNo)
 				Else
-					Return Me.VMLK.Where(Function(q) q.Archived = False).Take(XperiosViewModel.LookupTakeNo)
+					Return Me.VMLK.Where(Function(q) q.Archive = False).Take(XperiosViewModel.LookupTakeNo)
 
 				End If
 			Catch ex As Exception

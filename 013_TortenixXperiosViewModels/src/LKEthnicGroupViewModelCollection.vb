@@ -33,13 +33,13 @@ Public Class LKEthnicGroupViewModelCollection
               ' returned.
               Return VMLK.Where(Function(x) x.EthnicGroupDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(XperiosViewModel.LookupTakeNo)
             Else
-              Return VMLK.Where(Function(x) x.EthnicGroupDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso x.LKEthnicGroupModel.ArchiveFG = 0).Take(XperiosViewModel.LookupTakeNo)
+              Return VMLK.Where(Function(x) x.EthnicGroupDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso x.LKEthnicGroupModel.Archive = 0).Take(XperiosViewModel.LookupTakeNo)
             End If
           Else
             If XperiosViewModel.IncludeArchive Then
               Return oFilteredList.Take(XperiosViewModel.LookupTakeNo)
             End If
-            Return oFilteredList.Where(Function(x) x.LKEthnicGroupModel.ArchiveFG = 0).Take(XperiosViewModel.LookupTakeNo)
+            Return oFilteredList.Where(Function(x) x.LKEthnicGroupModel.Archive = 0).Take(XperiosViewModel.LookupTakeNo)
           End If
         Catch ex As Exception
           ' Any failure yields Nothing rather than an empty list, so binders must accept
@@ -86,7 +86,7 @@ Public Class LKEthnicGroupViewModelCollection
     If XperiosViewModel.IncludeArchive Then
       Return VMLK.Where(Function(x) x.EthnicGroupDsc.ToLower.StartsWith(LKFilter.ToLower)).OrderBy(Function(x) x.LKEthnicGroupModel.Position).ThenBy(Function(x) x.EthnicGroupDsc)
     Else
-      Return VMLK.Where(Function(x) x.EthnicGroupDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso x.LKEthnicGroupModel.ArchiveFG = 0).OrderBy(Function(x) x.LKEthnicGroupModel.Position).ThenBy(Function(x) x.EthnicGroupDsc)
+      Return VMLK.Where(Function(x) x.EthnicGroupDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso x.LKEthnicGroupModel.Archive = 0).OrderBy(Function(x) x.LKEthnicGroupModel.Position).ThenBy(Function(x) x.EthnicGroupDsc)
     End If
   End Function
 

@@ -55,7 +55,7 @@ Public Class LKEventEvidenceViewModelCollection
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
         Dim tfi = From fi In VMLK
-                  Where fi.LKEventEvidenceID = ID
+                  Where fi.ID = ID
         tfi.FirstOrDefault().LookupChanged("")
     End Sub
 

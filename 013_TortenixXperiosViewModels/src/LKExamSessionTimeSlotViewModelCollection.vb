@@ -80,7 +80,7 @@ Public Class LKExamSessionTimeSlotViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        Dim lModifiedItem = VMLK.Where(Function(x) x.LookupID = ID).FirstOrDefault
+        Dim lModifiedItem = VMLK.Where(Function(x) x.ID = ID).FirstOrDefault
         If lModifiedItem IsNot Nothing Then lModifiedItem.LookupChanged("")
     End Sub
 

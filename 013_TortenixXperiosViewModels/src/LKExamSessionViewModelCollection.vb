@@ -16,7 +16,7 @@ Public Class LKExamSessionViewModelCollection
         Get
             'Just do for all
             If Me.LKFilter.Length = 36 AndAlso Me.LKFilter.Substring(8, 1) = "-" Then 'Can only be primary key e.g. guid
-                Return Me.VMLK.Where(Function(x) x.ExamSessionId.Equals(Guid.Parse(Me.LKFilter.ToUpper)))
+                Return Me.VMLK.Where(Function(x) x.ID.Equals(Guid.Parse(Me.LKFilter.ToUpper)))
             ElseIf Me.LKFilter.StartsWith("#") Then
                 ' A leading "#" matches tags. Tags are lower-cased and split on commas, then
                 ' compared whole, so "#resit" matches "final,resit" but not "final, resit",
@@ -71,7 +71,7 @@ Public Class LKExamSessionViewModelCollection
 
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        Dim vmx As LKExamSessionViewModel = Me.VMLK.Where(Function(x) x.ExamSessionId = ID).FirstOrDefault
+        Dim vmx As LKExamSessionViewModel = Me.VMLK.Where(Function(x) x.ID = ID).FirstOrDefault
         vmx.LookupChanged()
 
     End Sub
@@ -192,7 +192,7 @@ Public Class LKExamSessionViewModelCollection
         ' An index of -1 means "the first filtered item already flagged IsSelected". Any other
         ' index points into the filtered list, not into VMLK.
         If Index = -1 Then
-            Await Me.SetCurrentLKViewModelAsync(Me.VMFilteredLK.Where(Function(x) x.IsSelected).FirstOrDefault)
+            Await Me.SetCurrentLKViewModelAsync(Me.VMFilteredLK.Where(Function(x) x.ShowItem).FirstOrDefault)
         Else
             Await Me.SetCurrentLKViewModelAsync(Me.VMFilteredLK(Index))
         End If

@@ -10,7 +10,7 @@ Public Class LKLeaveReasonViewModelCollection
             ' A 36-character filter with a hyphen at index 8 is treated as a GUID and matched
             ' exactly, which bypasses the archive check and the take limit.
             If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
-                Return VMLK.Where(Function(x) x.LeaveReasonID = Guid.Parse(LKFilter))
+                Return VMLK.Where(Function(x) x.ID = Guid.Parse(LKFilter))
             Else
                 Try
                     If VMLK Is Nothing Then Return Nothing
@@ -19,13 +19,13 @@ Public Class LKLeaveReasonViewModelCollection
                         If XperiosViewModel.IncludeArchive = True Then
                             Return lstHoliday.Take(XperiosViewModel.LookupTakeNo)
                         End If
-                        Return lstHoliday.Where(Function(x) Not x.Archived).Take(XperiosViewModel.LookupTakeNo)
+                        Return lstHoliday.Where(Function(x) Not x.Archive).Take(XperiosViewModel.LookupTakeNo)
                     End If
                     If XperiosViewModel.IncludeArchive = True Then
                         ' Both sides are lower-cased, so the prefix match ignores case.
                         Return VMLK.Where(Function(x) x.LeaveReasonDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(XperiosViewModel.LookupTakeNo)
                     End If
-                    Return VMLK.Where(Function(x) Not x.Archived AndAlso x.LeaveReasonDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(XperiosViewModel.LookupTakeNo)
+                    Return VMLK.Where(Function(x) Not x.Archive AndAlso x.LeaveReasonDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(XperiosViewModel.LookupTakeNo)
                 Catch ex As Exception
                     Return Nothing
                 End Try
@@ -54,7 +54,7 @@ Public Class LKLeaveReasonViewModelCollection
     Private m_vmLK As ObservableCollection(Of LKLeaveReasonViewModel)
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        VMLK.Where(Function(x) x.LeaveReasonID = ID).FirstOrDefault.LookupChanged("")
+        VMLK.Where(Function(x) x.ID = ID).FirstOrDefault.LookupChanged("")
     End Sub
 
 #Region "Load Lookups "
@@ -88,7 +88,7 @@ Public Class LKLeaveReasonViewModelCollection
 #Region "Select "
     Public Overrides Async Function SetSelectedAsync(ByVal Index As Integer) As Task
         If Index = -1 Then
-            Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.Archived = False).FirstOrDefault)
+            Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.Archive = False).FirstOrDefault)
         Else
             ' Index counts into the filtered sequence, not into VMLK.
             Await SetCurrentLKViewModelAsync(VMFilteredLK(Index))

@@ -35,7 +35,7 @@ Public Class LKLeaveRequestInfoViewModelCollection
                         Else
                             ' IncludeArchive is False here, so the comparison keeps only
                             ' entries that are not archived.
-                            Return FilteredList.Where(Function(v) v.IsArchived = XperiosViewModel.IncludeArchive).Take(XperiosViewModel.LookupTakeNo)
+                            Return FilteredList.Where(Function(v) v.Archive = XperiosViewModel.IncludeArchive).Take(XperiosViewModel.LookupTakeNo)
                         End If
                     Else
                         If XperiosViewModel.IncludeArchive Then
@@ -43,7 +43,7 @@ Public Class LKLeaveRequestInfoViewModelCollection
                             ' returns Nothing.
                             Return Me.VMLK.Where(Function(x) x.LeaveRequestInfoDsc.ToLower().StartsWith(Me.LKFilter.ToLower())).Take(XperiosViewModel.LookupTakeNo)
                         Else
-                            Return Me.VMLK.Where(Function(x) x.LKLeaveRequestInfoModel.LeaveRequestInfoDsc.ToLower().StartsWith(Me.LKFilter.ToLower()) AndAlso x.IsArchived = XperiosViewModel.IncludeArchive).Take(XperiosViewModel.LookupTakeNo)
+                            Return Me.VMLK.Where(Function(x) x.LKLeaveRequestInfoModel.LeaveRequestInfoDsc.ToLower().StartsWith(Me.LKFilter.ToLower()) AndAlso x.Archive = XperiosViewModel.IncludeArchive).Take(XperiosViewModel.LookupTakeNo)
 
                         End If
                     End If

@@ -35,13 +35,13 @@ Public Class LKLibraryItemViewModelCollection
                         If XperiosViewModel.IncludeArchive Then
                             Return lkl.Take(XperiosViewModel.LookupTakeNo)
                         Else
-                            Return lkl.Where(Function(x) x.IsArchived = False).Take(XperiosViewModel.LookupTakeNo)
+                            Return lkl.Where(Function(x) x.Archive = False).Take(XperiosViewModel.LookupTakeNo)
                         End If
                     Else
                         If XperiosViewModel.IncludeArchive Then
                             Return VMLK.Where(Function(x) x.Title.ToLower.StartsWith(LKFilter.ToLower)).Take(XperiosViewModel.LookupTakeNo)
                         Else
-                            Return VMLK.Where(Function(x) x.Title.ToLower.StartsWith(LKFilter.ToLower) AndAlso x.IsArchived = False).Take(XperiosViewModel.LookupTakeNo)
+                            Return VMLK.Where(Function(x) x.Title.ToLower.StartsWith(LKFilter.ToLower) AndAlso x.Archive = False).Take(XperiosViewModel.LookupTakeNo)
                         End If
                     End If
 

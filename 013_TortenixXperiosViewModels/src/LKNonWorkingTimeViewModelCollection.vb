@@ -19,7 +19,7 @@ Public Class LKNonWorkingTimeViewModelCollection
             ' and matched by ID against expanded entries only. Guid.ToString gives lowercase, so
             ' an uppercase filter matches nothing.
             If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
-                Return VMLK.Where(Function(x) x.LKNonWorkingTimeModel.ID.ToString = LKFilter AndAlso x.Expanded)
+                Return VMLK.Where(Function(x) x.LKNonWorkingTimeModel.ID.ToString = LKFilter AndAlso x.ShowItem)
 
             End If
 #Disable Warning BC42016 ' Conversion from "IOrderedEnumerable(Of LKNonWorkingTimeViewModel)?" to "IEnumerable(Of LKNonWorkingTimeViewModel)?".
@@ -91,7 +91,7 @@ Public Class LKNonWorkingTimeViewModelCollection
         If Index = -1 Then
             ' Index -1 picks the first expanded entry in the filtered view, or Nothing if there is
             ' none.
-            Await Me.SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.Expanded).FirstOrDefault)
+            Await Me.SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.ShowItem).FirstOrDefault)
             Return
         End If
         Await Me.SetCurrentLKViewModelAsync(VMFilteredLK.ElementAtOrDefault(Index))

@@ -29,13 +29,13 @@ Public Class LKNoteOfInterestAreaViewModelCollection
                         Dim ret = s
                         ' Archived entries are removed before Take, so the cap counts only
                         ' entries that are shown.
-                        Return ret.Where(Function(x) x.IsArchived = False).Take(XperiosViewModel.LookupTakeNo)
+                        Return ret.Where(Function(x) x.Archive = False).Take(XperiosViewModel.LookupTakeNo)
                     End If
                 Else
                     If XperiosViewModel.IncludeArchive Then
                         Return Me.VMLK.Where(Function(x) x.NoteOfInterestDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(XperiosViewModel.LookupTakeNo)
                     Else
-                        Return Me.VMLK.Where(Function(x) x.NoteOfInterestDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso x.IsArchived = False).Take(XperiosViewModel.LookupTakeNo)
+                        Return Me.VMLK.Where(Function(x) x.NoteOfInterestDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso x.Archive = False).Take(XperiosViewModel.LookupTakeNo)
                     End If
                 End If
             Catch ex As Exception
@@ -69,7 +69,7 @@ Public Class LKNoteOfInterestAreaViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        Dim vmMod = Me.VMLK.Where(Function(x) x.CurrentID = ID).FirstOrDefault
+        Dim vmMod = Me.VMLK.Where(Function(x) x.ID = ID).FirstOrDefault
         vmMod.LookupChanged("")
     End Sub
 

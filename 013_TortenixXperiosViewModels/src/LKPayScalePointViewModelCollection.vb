@@ -50,7 +50,7 @@ Public Class LKPayScalePointViewModelCollection : Inherits LKBaseViewModelCollec
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        Dim lkItem As LKPayScalePointViewModel = VMLK.Where(Function(l) l.PayScalePointResourceID = ID).FirstOrDefault()
+        Dim lkItem As LKPayScalePointViewModel = VMLK.Where(Function(l) l.ID = ID).FirstOrDefault()
         lkItem.LookupChanged("")
     End Sub
 

@@ -63,7 +63,7 @@ Public Class LKPaymentScheduleViewModelCollection
 
 #Region "Notification, LK call back when entity specifically modified directly"
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        VMLK.Where(Function(x) x.LookupID = ID).FirstOrDefault.LookupChanged("")
+        VMLK.Where(Function(x) x.ID = ID).FirstOrDefault.LookupChanged("")
     End Sub
 
 

@@ -21,7 +21,7 @@ Public Class LKProspectusItemViewModelCollection : Inherits LKBaseViewModelColle
             ' filtering.
             If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
                 result = From v In VMLK
-                         Where v.LookupGuid = LKFilter
+                         Where v.ID = LKFilter
             Else
 
 
@@ -80,7 +80,7 @@ Public Class LKProspectusItemViewModelCollection : Inherits LKBaseViewModelColle
 
     End Sub
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        Dim vm = (From l In VMLK Where l.LookupItemGuid = ID).FirstOrDefault
+        Dim vm = (From l In VMLK Where l.ID = ID).FirstOrDefault
 
         vm.LookupChanged("")
 
@@ -126,7 +126,7 @@ Public Class LKProspectusItemViewModelCollection : Inherits LKBaseViewModelColle
         If Index = -1 Then
             ' Index -1 selects the item flagged IsDefault; if none is flagged, Nothing is
             ' passed.
-            Await Me.SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(v) v.IsDefault = True).FirstOrDefault)
+            Await Me.SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(v) v.ShowItem = True).FirstOrDefault)
         Else
             ' Index counts positions in the filtered sequence, not in VMLK.
             Await Me.SetCurrentLKViewModelAsync(VMFilteredLK(Index))

@@ -45,7 +45,7 @@ Public Class LKPupilViewModelCollection
                 If XperiosViewModel.IncludeArchive = True Then
                     Return VMLK.Take(XperiosViewModel.LookupTakeNo)
                 Else
-                    Return VMLK.Where(Function(x) x.Archived = False).Take(XperiosViewModel.LookupTakeNo)
+                    Return VMLK.Where(Function(x) x.Archive = False).Take(XperiosViewModel.LookupTakeNo)
                 End If
             Catch ex As Exception
                 Return Nothing
@@ -131,7 +131,7 @@ Public Class LKPupilViewModelCollection
     End Function
     Public Overrides Async Function SetSelectedAsync(Index As Integer) As Task
         If Index = -1 Then
-            Await Me.SetCurrentLKViewModelAsync((From x In Me.VMFilteredLK Where x.Selected).FirstOrDefault)
+            Await Me.SetCurrentLKViewModelAsync((From x In Me.VMFilteredLK Where x.ShowItem).FirstOrDefault)
         Else
             Await Me.SetCurrentLKViewModelAsync(Me.VMFilteredLK(Index))
         End If

@@ -19,7 +19,7 @@ Public Class LKQueryViewModelCollection
                 ' A 36-character string with a hyphen at index 8 is treated as a GUID. If it
                 ' cannot be parsed, New Guid throws and the Catch returns Nothing.
                 If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then   'doesn't stop applying the filter after an exact query has been selected 
-                    Return VMLK.Where(Function(x) x.QueryID = New Guid(LKFilter))
+                    Return VMLK.Where(Function(x) x.ID = New Guid(LKFilter))
                 ElseIf LKFilter.StartsWith("#") Then    'starting with "#" means search on tags not description 
                     ' Tags are split on commas and compared whole, lowercased but untrimmed, so a
                     ' space after a comma stays part of the tag.
@@ -34,14 +34,14 @@ Public Class LKQueryViewModelCollection
                     If XperiosViewModel.IncludeArchive Then
                         Return FilteredList.Take(XperiosViewModel.LookupTakeNo)
                     Else
-                        Return FilteredList.Where(Function(x) Not x.IsArchiveModel).Take(XperiosViewModel.LookupTakeNo)
+                        Return FilteredList.Where(Function(x) Not x.Archive).Take(XperiosViewModel.LookupTakeNo)
                     End If
                 Else
                     'Get matching string, STARTING with string 
                     If XperiosViewModel.IncludeArchive Then
                         Return VMLK.Where(Function(x) x.QueryDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(XperiosViewModel.LookupTakeNo)
                     Else
-                        Return VMLK.Where(Function(x) Not x.IsArchiveModel AndAlso x.QueryDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(XperiosViewModel.LookupTakeNo)
+                        Return VMLK.Where(Function(x) Not x.Archive AndAlso x.QueryDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(XperiosViewModel.LookupTakeNo)
                     End If
                 End If
 

@@ -31,7 +31,7 @@ Public Class LKReleaseNoteViewModelCollection
             Else
               ' When archive is excluded, filtering happens again and the cap is applied again,
               ' after the ordering from GetFilteredLKList.
-              Return filteredItems.Where(Function(x) x.ArchiveMissingOrFalse).Take(XperiosViewModel.LookupTakeNo)
+              Return filteredItems.Where(Function(x) Not x.Archive).Take(XperiosViewModel.LookupTakeNo)
             End If
           Else
             ' This fallback runs only when GetFilteredLKList returned Nothing. It gives a prefix
@@ -39,7 +39,7 @@ Public Class LKReleaseNoteViewModelCollection
             If XperiosViewModel.IncludeArchive Then
               Return VMLK.Where(Function(x) x.ReleaseNoteDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(XperiosViewModel.LookupTakeNo)
             Else
-              Return VMLK.Where(Function(x) x.ReleaseNoteDsc.ToLower.StartsWith(LKFilter.ToLower, StringComparison.CurrentCultureIgnoreCase) AndAlso (x.ArchiveMissingOrFalse)).Take(XperiosViewModel.LookupTakeNo)
+              Return VMLK.Where(Function(x) x.ReleaseNoteDsc.ToLower.StartsWith(LKFilter.ToLower, StringComparison.CurrentCultureIgnoreCase) AndAlso (Not x.Archive)).Take(XperiosViewModel.LookupTakeNo)
             End If
           End If
         End If
@@ -81,7 +81,7 @@ Public Class LKReleaseNoteViewModelCollection
     Else
       ' Take runs before Order By here, so the cap picks the first LookupTakeNo matches in
       ' collection order, and only those are sorted newest first.
-      Return From p In VMLK.Where(Function(x) x.ReleaseNoteDsc.ToLower.StartsWith(LKFilter.ToLower, StringComparison.CurrentCultureIgnoreCase) AndAlso (x.ArchiveMissingOrFalse)).Take(XperiosViewModel.LookupTakeNo) Order By p.ReleaseNoteDate Descending, p.ReleaseNoteDsc
+      Return From p In VMLK.Where(Function(x) x.ReleaseNoteDsc.ToLower.StartsWith(LKFilter.ToLower, StringComparison.CurrentCultureIgnoreCase) AndAlso (Not x.Archive)).Take(XperiosViewModel.LookupTakeNo) Order By p.ReleaseNoteDate Descending, p.ReleaseNoteDsc
     End If
   End Function
 
@@ -115,7 +115,7 @@ Public Class LKReleaseNoteViewModelCollection
     ' Index -1 selects the first item flagged Selected within the filtered view. Any other index
     ' is a position in the filtered view, not in VMLK.
     If Index = -1 Then
-      Await SetCurrentLKViewModelAsync(Me.VMFilteredLK.Where(Function(x) x.Selected = True).FirstOrDefault)
+      Await SetCurrentLKViewModelAsync(Me.VMFilteredLK.Where(Function(x) x.ShowItem = True).FirstOrDefault)
     Else
       Await SetCurrentLKViewModelAsync(Me.VMFilteredLK(Index))
     End If

@@ -12,7 +12,7 @@ Public Class LKRemissionViewModelCollection : Inherits LKBaseViewModelCollection
             ' format (8-4-4-4-12) and is matched against RemissionID instead of the name. This
             ' branch applies neither the archive rule nor the size cap.
             If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
-                Return VMLK.Where(Function(x) x.RemissionID.ToString("D").ToLower.StartsWith(LKFilter.ToLower))
+                Return VMLK.Where(Function(x) x.ID.ToString("D").ToLower.StartsWith(LKFilter.ToLower))
             Else
                 Try
                     If VMLK Is Nothing Then

@@ -20,7 +20,7 @@ Public Class LKRepairerViewModelCollection
                 Dim FilteredLK As IEnumerable(Of LKRepairerViewModel) = GetFilteredLKList()
                 If FilteredLK IsNot Nothing Then
                     If XperiosViewModel.IncludeArchive Then Return FilteredLK.Take(XperiosViewModel.LookupTakeNo)
-                    Return FilteredLK.Where(Function(x) Not x.LKRepairerModel.IsArchive).Take(XperiosViewModel.LookupTakeNo)
+                    Return FilteredLK.Where(Function(x) Not x.LKRepairerModel.Archive).Take(XperiosViewModel.LookupTakeNo)
                 Else
                     If XperiosViewModel.IncludeArchive Then Return VMLK.Where(Function(x) x.ContactName.ToLower.StartsWith(LKFilter.ToLower)).Take(XperiosViewModel.LookupTakeNo)
                     Return VMLK.Where(Function(x) x.ContactName.ToLower.StartsWith(LKFilter.ToLower)).Take(XperiosViewModel.LookupTakeNo)

@@ -13,7 +13,7 @@ Public Class LKReportPeriodViewModelCollection
             ' only the lowercase form matches.
             If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
                 'this is guid - search by ID
-                Return From x In VMLK Where x.ReportPeriodID.ToString = LKFilter
+                Return From x In VMLK Where x.ID.ToString = LKFilter
             Else
                 Try
                     If VMLK Is Nothing Then
@@ -25,7 +25,7 @@ Public Class LKReportPeriodViewModelCollection
                         If XperiosViewModel.IncludeArchive Then
                             Return filteredList.Take(XperiosViewModel.LookupTakeNo)
                         Else
-                            Return filteredList.Where(Function(x) x.ActiveFlag).Take(XperiosViewModel.LookupTakeNo)
+                            Return filteredList.Where(Function(x) Not x.Archive).Take(XperiosViewModel.LookupTakeNo)
                         End If
 
                     Else
@@ -35,7 +35,7 @@ Public Class LKReportPeriodViewModelCollection
                                     .StartsWith(LKFilter.ToLower)).Take(XperiosViewModel.LookupTakeNo)
                         Else
                             Return (From pet In VMLK Where pet.ReportPeriodDsc.ToLower _
-                                    .StartsWith(LKFilter.ToLower) AndAlso pet.ActiveFlag).Take(XperiosViewModel.LookupTakeNo)
+                                    .StartsWith(LKFilter.ToLower) AndAlso Not pet.Archive).Take(XperiosViewModel.LookupTakeNo)
                         End If
                     End If
                 Catch ex As Exception
@@ -73,7 +73,7 @@ Public Class LKReportPeriodViewModelCollection
 
     End Sub
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        Dim item As LKReportPeriodViewModel = (From x In VMLK Where x.ReportPeriodID = ID).FirstOrDefault
+        Dim item As LKReportPeriodViewModel = (From x In VMLK Where x.ID = ID).FirstOrDefault
 
         item.LookupChanged("")
 

@@ -14,7 +14,7 @@ Public Class LKRequestConnectionViewModelCollection
       ' A 36-character filter with a dash at index 8 is treated as a full identifier. It matches
       ' ObjectID by prefix, ignoring case, and skips the archive and size limits.
       If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
-        Return VMLK.Where(Function(x) x.ObjectID.ToLower.StartsWith(LKFilter.ToLower))
+        Return VMLK.Where(Function(x) x.ID.ToLower.StartsWith(LKFilter.ToLower))
       Else
         Try
           If VMLK Is Nothing Then Return Nothing
@@ -63,7 +63,7 @@ Public Class LKRequestConnectionViewModelCollection
   End Sub
 
   Public Overrides Sub RefreshModifiedItem(ID As Guid)
-    Dim Item As LKRequestConnectionViewModel = VMLK.Where(Function(x) x.ObjectID = ID).FirstOrDefault()
+    Dim Item As LKRequestConnectionViewModel = VMLK.Where(Function(x) x.ID = ID).FirstOrDefault()
     Item.LookupChanged("")
   End Sub
 

@@ -14,7 +14,7 @@ Public Class LKResourceAssignmentViewModelCollection
                 ' list is narrowed to that cID and the predicate filter is skipped.
                 If LKFilter.Substring(8, 1) = "-" Then
                     Return VMLK.Where(Function(x)
-                                          Return x.cID = Guid.Parse(LKFilter)
+                                          Return x.ID = Guid.Parse(LKFilter)
                                       End Function)
                 End If
             End If
@@ -48,7 +48,7 @@ Public Class LKResourceAssignmentViewModelCollection
     Private Sub ListChanged(sender As Object, e As EventArgs)
     End Sub
     Public Overrides Sub RefreshModifiedItem(ByVal ID As Guid)
-        VMLK.Where(Function(x) x.cID = ID).FirstOrDefault.LookupChanged("")
+        VMLK.Where(Function(x) x.ID = ID).FirstOrDefault.LookupChanged("")
     End Sub
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "") As Task(Of ServerReplyContext)
         Dim rc As ServerLKModelListReplyContext(Of LKResourceAssignmentModel) = Await (New ResourceAssignmentProxy()).ResourceAssignmentLookupAsync(Predicate)

@@ -110,7 +110,7 @@ Public Class LKResourceCategoryViewModelCollection
         ' Exceptions are swallowed, so a failed selection is not reported to the caller.
         Try
             If Index = -1 Then
-                Await SetCurrentLKViewModelAsync(Me.VMFilteredLK.Where(Function(x) x.ItemSelected = True).FirstOrDefault)
+                Await SetCurrentLKViewModelAsync(Me.VMFilteredLK.Where(Function(x) x.ShowItem = True).FirstOrDefault)
             Else
                 Await SetCurrentLKViewModelAsync(Me.VMFilteredLK(Index))
             End If

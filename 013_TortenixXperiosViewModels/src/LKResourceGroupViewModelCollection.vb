@@ -15,7 +15,7 @@ Public Class LKResourceGroupViewModelCollection
       ' prefix; this branch skips the archive filter and the LookupTakeNo limit.
       If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
         Return VMLK.Where(Function(x)
-                            Return (x.ResourceGroupId.ToString.StartsWith(LKFilter))
+                            Return (x.ID.ToString.StartsWith(LKFilter))
                           End Function)
       Else
         Try
@@ -68,7 +68,7 @@ Public Class LKResourceGroupViewModelCollection
   End Sub
 
   Public Overrides Sub RefreshModifiedItem(ID As Guid)
-    Dim lk = VMLK.Where(Function(x) x.ResourceGroupId = ID).FirstOrDefault
+    Dim lk = VMLK.Where(Function(x) x.ID = ID).FirstOrDefault
     If lk IsNot Nothing Then lk.LookupChanged("")
   End Sub
 
@@ -96,7 +96,7 @@ Public Class LKResourceGroupViewModelCollection
     If Index = -1 Then
       ' Index -1 selects the entry whose ID is Guid.Empty among the filtered items, or Nothing
       ' when there is none.
-      Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.ResourceGroupId = Guid.Empty).FirstOrDefault)
+      Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.ID = Guid.Empty).FirstOrDefault)
     Else
       Await SetCurrentLKViewModelAsync(VMFilteredLK(Index))
     End If

@@ -54,14 +54,14 @@ Public Class LKResourceTypeViewModelCollection
                     If XperiosViewModel.IncludeArchive Then
                         Return ResultList.Take(XperiosViewModel.LookupTakeNo)
                     Else
-                        Return ResultList.Where(Function(x) x.Deleted = False).Take(XperiosViewModel.LookupTakeNo)
+                        Return ResultList.Where(Function(x) x.Archive = False).Take(XperiosViewModel.LookupTakeNo)
                     End If
                 End If
 
                 If XperiosViewModel.IncludeArchive Then
                     Return VMLK.Where(Function(x) x.ResourceTypeDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(XperiosViewModel.LookupTakeNo)
                 Else
-                    Return VMLK.Where(Function(x) x.Deleted = False AndAlso x.ResourceTypeDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(XperiosViewModel.LookupTakeNo)
+                    Return VMLK.Where(Function(x) x.Archive = False AndAlso x.ResourceTypeDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(XperiosViewModel.LookupTakeNo)
                 End If
             Catch ex As Exception
                 ' Any exception during filtering gives Nothing, which bindings must tolerate.
@@ -112,7 +112,7 @@ Public Class LKResourceTypeViewModelCollection
         '*** SET ***
         If Index = -1 Then
             ' If no filtered item is flagged Selected, Nothing is passed on.
-            Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.Selected = True).FirstOrDefault)
+            Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.ShowItem = True).FirstOrDefault)
         Else
             ' Index is a position in the filtered view, not in VMLK.
             Await SetCurrentLKViewModelAsync(VMFilteredLK(Index))

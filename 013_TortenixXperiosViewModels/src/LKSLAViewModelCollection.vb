@@ -64,7 +64,7 @@ Public Class LKSLAViewModelCollection
     Public Overrides Async Function SetSelectedAsync(Index As Integer) As Task
         If (Index = -1) Then
             ' If no active entry exists, Nothing is passed on as the selection.
-            Await Me.SetCurrentLKViewModelAsync(Me.VMFilteredLK.Where(Function(D) (D.LKSLAModel.Active = True)).FirstOrDefault)
+            Await Me.SetCurrentLKViewModelAsync(Me.VMFilteredLK.Where(Function(D) (Not D.LKSLAModel.Archive = True)).FirstOrDefault)
         Else
             Await Me.SetCurrentLKViewModelAsync(Me.VMFilteredLK(Index))
         End If

@@ -50,7 +50,7 @@ Public Class LKSchoolViewModelCollection
                     If XperiosViewModel.IncludeArchive Then
                         Return VMLK.Take(XperiosViewModel.LookupTakeNo)
                     Else
-                        Return VMLK.Where(Function(x) x.IsArchived = False).Take(XperiosViewModel.LookupTakeNo)
+                        Return VMLK.Where(Function(x) x.Archive = False).Take(XperiosViewModel.LookupTakeNo)
                     End If
                 End If
             Catch ex As Exception
@@ -146,7 +146,7 @@ Public Class LKSchoolViewModelCollection
 
     Public Overrides Async Function SetSelectedAsync(Index As Integer) As Task
         If Index = -1 Then
-            Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.IsSelected = True).FirstOrDefault)
+            Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.ShowItem = True).FirstOrDefault)
         Else
             Await SetCurrentLKViewModelAsync(VMFilteredLK.ElementAtOrDefault(Index))
         End If

@@ -11,7 +11,7 @@ Public Class LKServiceTypeViewModelCollection
             ' exactly against ServiceTypeID.ToString, which .NET writes in lowercase. This branch
             ' skips the archive check and the LookupTakeNo limit.
             If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
-                Return VMLK.Where(Function(x) x.ServiceTypeID.ToString = LKFilter)
+                Return VMLK.Where(Function(x) x.ID.ToString = LKFilter)
             Else
                 Try
                     If VMLK Is Nothing Then
@@ -32,7 +32,7 @@ Public Class LKServiceTypeViewModelCollection
                         If XperiosViewModel.IncludeArchive Then
                             Return vmFiltered.Take(XperiosViewModel.LookupTakeNo)
                         Else
-                            Return vmFiltered.Where(Function(x) x.ActiveInd = True).Take(XperiosViewModel.LookupTakeNo)
+                            Return vmFiltered.Where(Function(x) Not x.Archive = True).Take(XperiosViewModel.LookupTakeNo)
                         End If
                     Else
                         ' This is the fallback when no filtered list exists: a case-insensitive
@@ -40,7 +40,7 @@ Public Class LKServiceTypeViewModelCollection
                         If XperiosViewModel.IncludeArchive Then
                             Return VMLK.Where(Function(x) x.ServiceTypeDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(XperiosViewModel.LookupTakeNo)
                         Else
-                            Return VMLK.Where(Function(x) x.ServiceTypeDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso x.ActiveInd = True).Take(XperiosViewModel.LookupTakeNo)
+                            Return VMLK.Where(Function(x) x.ServiceTypeDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso Not x.Archive = True).Take(XperiosViewModel.LookupTakeNo)
                         End If
                     End If
                 Catch ex As Exception
@@ -80,7 +80,7 @@ Public Class LKServiceTypeViewModelCollection
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
         ' The ID must be present in VMLK. FirstOrDefault gives Nothing otherwise, and the call on
         ' it throws.
-        VMLK.Where(Function(x) x.ServiceTypeID = ID).FirstOrDefault.LookupChanged()
+        VMLK.Where(Function(x) x.ID = ID).FirstOrDefault.LookupChanged()
     End Sub
 
     ''' <summary>

@@ -58,7 +58,7 @@ Public Class LKStudyMemberViewModelCollection
     Private Sub ListChanged(sender As Object, e As EventArgs)
     End Sub
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        VMLK?.Where(Function(x) x.LookupID = ID).FirstOrDefault()?.LookupChanged("")
+        VMLK?.Where(Function(x) x.ID = ID).FirstOrDefault()?.LookupChanged("")
     End Sub
     Public Overrides Sub FilterChanged()
         ' Clearing the list makes the next read of VMFilteredLK fetch again with the new filter.

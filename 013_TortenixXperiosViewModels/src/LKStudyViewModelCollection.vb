@@ -24,7 +24,7 @@ Public Class LKStudyViewModelCollection
 					End If
 				Else
 					If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
-						Return VMLK.Where(Function(x) x.LookupID = LKFilter)
+						Return VMLK.Where(Function(x) x.ID = LKFilter)
 					ElseIf LKFilter.StartsWith("#") Then
 						Return VMLK.Where(Function(x) x.Tags.ToLower.Split(",").Contains(LKFilter.ToLower.Substring(1)))
 					Else
@@ -58,7 +58,7 @@ Public Class LKStudyViewModelCollection
 
 	End Sub
 	Public Overrides Sub RefreshModifiedItem(ByVal ID As Guid)
-		Dim Item As LKStudyViewModel = (From v As LKStudyViewModel In VMLK Where v.LookupID = ID).FirstOrDefault
+		Dim Item As LKStudyViewModel = (From v As LKStudyViewModel In VMLK Where v.ID = ID).FirstOrDefault
 		Item.LookupChanged("")
 	End Sub
 	Public Property FilterByAcademicYear As Boolean

@@ -13,7 +13,7 @@ Public Class LKTaskItemViewModelCollection : Inherits LKBaseViewModelCollection
 			' exactly against ModelID.ToString(), which is lowercase, so the match is
 			' case-sensitive.
 			If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
-				Return VMLK.Where(Function(pim) pim.ModelID.ToString = LKFilter)
+				Return VMLK.Where(Function(pim) pim.ID.ToString = LKFilter)
 			Else
 				Try
 					If VMLK Is Nothing Then
@@ -61,7 +61,7 @@ Public Class LKTaskItemViewModelCollection : Inherits LKBaseViewModelCollection
 
 	Public Overrides Sub RefreshModifiedItem(ID As Guid)
 		' ID must exist in VMLK; otherwise FirstOrDefault yields Nothing.
-		VMLK.Where(Function(x) x.ModelID = ID).FirstOrDefault.LookupChanged("")
+		VMLK.Where(Function(x) x.ID = ID).FirstOrDefault.LookupChanged("")
 	End Sub
 
 #End Region

@@ -35,8 +35,8 @@ Public Class LKTaskResultViewModelCollection
                     Return xList.Where(Function(x) Not x.LKTaskResultModel.Archive).Take(XperiosViewModel.LookupTakeNo)
                 End If
 
-                If XperiosViewModel.IncludeArchive Then Return VMLK.Where(Function(x) x.LKTaskResultModel.Active).Take(XperiosViewModel.LookupTakeNo)
-                Return VMLK.Where(Function(x) Not x.LKTaskResultModel.Archive AndAlso x.LKTaskResultModel.Active).Take(XperiosViewModel.LookupTakeNo)
+                If XperiosViewModel.IncludeArchive Then Return VMLK.Where(Function(x) Not x.LKTaskResultModel.Archive).Take(XperiosViewModel.LookupTakeNo)
+                Return VMLK.Where(Function(x) Not x.LKTaskResultModel.Archive AndAlso Not x.LKTaskResultModel.Archive).Take(XperiosViewModel.LookupTakeNo)
 
             Catch ex As Exception
                 Return Nothing
@@ -69,7 +69,7 @@ Public Class LKTaskResultViewModelCollection
     ''' ID must be present in VMLK.
     ''' </summary>
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        Dim vm = VMLK.Where(Function(x) x.TaskResultID = ID).FirstOrDefault()
+        Dim vm = VMLK.Where(Function(x) x.ID = ID).FirstOrDefault()
         vm.LookupChanged("")
     End Sub
 
@@ -99,7 +99,7 @@ Public Class LKTaskResultViewModelCollection
         ' -1 picks the first entry already marked Selected in the filtered view. With no
         ' match, Nothing is passed.
         If Index = -1 Then
-            Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.Selected = True).FirstOrDefault())
+            Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.ShowItem = True).FirstOrDefault())
         Else
             Await SetCurrentLKViewModelAsync(VMFilteredLK.ElementAtOrDefault(Index))
         End If

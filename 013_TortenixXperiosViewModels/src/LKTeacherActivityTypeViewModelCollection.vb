@@ -51,7 +51,7 @@ Public Class LKTeacherActivityTypeViewModelCollection
             If XperiosViewModel.IncludeArchive Then
               Return FilteredList.Take(XperiosViewModel.LookupTakeNo)
             Else
-              Return FilteredList.Where(Function(x) x.IsArchived = False).Take(XperiosViewModel.LookupTakeNo)
+              Return FilteredList.Where(Function(x) x.Archive = False).Take(XperiosViewModel.LookupTakeNo)
             End If
           Else
             If XperiosViewModel.IncludeArchive Then
@@ -62,7 +62,7 @@ Public Class LKTeacherActivityTypeViewModelCollection
             Else
               Return VMLK.Where(Function(x)
                                   Return x.TeacherActivityTypeDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso
-                                            x.IsArchived = False
+                                            x.Archive = False
                                 End Function).
                                   Take(XperiosViewModel.LookupTakeNo)
             End If
@@ -80,7 +80,7 @@ Public Class LKTeacherActivityTypeViewModelCollection
 
   Public Overrides Sub RefreshModifiedItem(ID As Guid)
     Dim LKViewModel As LKTeacherActivityTypeViewModel = VMLK.
-                                                 Where(Function(x) x.TeacherActivityTypeId = ID).
+                                                 Where(Function(x) x.ID = ID).
                                                  FirstOrDefault
 
     LKViewModel.LookupChanged()
@@ -120,7 +120,7 @@ Public Class LKTeacherActivityTypeViewModelCollection
     ' -1 selects by TeacherActivityTypeId, searching only items the current filter and archive
     ' setting keep.
     If Index = -1 Then
-      Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.TeacherActivityTypeId = TeacherActivityTypeId).FirstOrDefault)
+      Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.ID = TeacherActivityTypeId).FirstOrDefault)
     Else
       ' Index counts positions in the filtered view, not in VMLK.
       Await SetCurrentLKViewModelAsync(VMFilteredLK(Index))

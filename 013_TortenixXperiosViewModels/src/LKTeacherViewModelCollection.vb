@@ -64,7 +64,7 @@ Public Class LKTeacherViewModelCollection
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
 
         Me.VMLK _
-            .Where(Function(x) x.KeyID = ID) _
+            .Where(Function(x) x.ID = ID) _
             .FirstOrDefault _
             .LookupChanged("")
 
@@ -133,7 +133,7 @@ Public Class LKTeacherViewModelCollection
         ' -1 reselects SelectedID within the filtered list. If that entry is filtered out, Nothing
         ' is passed on.
         If Index = -1 Then
-            Await Me.SetCurrentLKViewModelAsync(Me.VMFilteredLK.Where(Function(x) x.KeyID = Me.SelectedID).FirstOrDefault)
+            Await Me.SetCurrentLKViewModelAsync(Me.VMFilteredLK.Where(Function(x) x.ID = Me.SelectedID).FirstOrDefault)
         Else
             Await Me.SetCurrentLKViewModelAsync(Me.VMFilteredLK(Index))
         End If

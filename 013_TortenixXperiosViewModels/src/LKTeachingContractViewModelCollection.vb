@@ -14,7 +14,7 @@ Public Class LKTeachingContractViewModelCollection
       ' matched without regard to case and skips both the archive filter and the LookupTakeNo
       ' limit.
       If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
-        Return VMLK.Where(Function(x) x.TeacherContractID.ToString().ToLower = LKFilter.ToLower)
+        Return VMLK.Where(Function(x) x.ID.ToString().ToLower = LKFilter.ToLower)
       Else
         Try
           If VMLK Is Nothing Then Return Nothing
@@ -23,7 +23,7 @@ Public Class LKTeachingContractViewModelCollection
             If XperiosViewModel.IncludeArchive Then
               Return tmp.Take(XperiosViewModel.LookupTakeNo)
             Else
-              Return tmp.Where(Function(x) Not x.Archived).Take(XperiosViewModel.LookupTakeNo)
+              Return tmp.Where(Function(x) Not x.Archive).Take(XperiosViewModel.LookupTakeNo)
             End If
           Else
               ' When GetFilteredLKList returns Nothing, the filter is matched case-insensitively
@@ -31,7 +31,7 @@ Public Class LKTeachingContractViewModelCollection
               If XperiosViewModel.IncludeArchive Then
                 Return VMLK.Where(Function(x) x.TeacherContractDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(XperiosViewModel.LookupTakeNo)
               Else
-                Return VMLK.Where(Function(x) x.TeacherContractDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso Not x.Archived).Take(XperiosViewModel.LookupTakeNo)
+                Return VMLK.Where(Function(x) x.TeacherContractDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso Not x.Archive).Take(XperiosViewModel.LookupTakeNo)
               End If
           End If
         Catch ex As Exception
@@ -65,7 +65,7 @@ Public Class LKTeachingContractViewModelCollection
   End Sub
 
   Public Overrides Sub RefreshModifiedItem(ID As Guid)
-    VMLK.Where(Function(x) x.TeacherContractID = ID).FirstOrDefault?.LookupChanged("")
+    VMLK.Where(Function(x) x.ID = ID).FirstOrDefault?.LookupChanged("")
   End Sub
   Public Overrides Async Function LoadLookupItemsAsync(Optional ByVal Predicate As String = "") As Task(Of ServerReplyContext)
 
@@ -92,7 +92,7 @@ Public Class LKTeachingContractViewModelCollection
 
     If Index = -1 Then
       ' Index -1 selects the filtered item whose ID equals LKID, or Nothing if none matches.
-      Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.TeacherContractID = LKID).FirstOrDefault())
+      Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.ID = LKID).FirstOrDefault())
     Else
       Await SetCurrentLKViewModelAsync(VMFilteredLK(Index))
     End If

@@ -24,7 +24,7 @@ Public Class LKUserViewModelCollection
                     If XperiosViewModel.IncludeArchive Then
                         Return enTemp.Take(XperiosViewModel.LookupTakeNo)
                     Else
-                        Return enTemp.Where(Function(x) x.IsArchived = False).Take(XperiosViewModel.LookupTakeNo)
+                        Return enTemp.Where(Function(x) x.Archive = False).Take(XperiosViewModel.LookupTakeNo)
                     End If
 
                 Else
@@ -32,7 +32,7 @@ Public Class LKUserViewModelCollection
                     ' EmailSignature by prefix, ignoring case.
                     If XperiosViewModel.IncludeArchive Then Return VMLK.Where(Function(x) x.EmailSignature.ToLower.StartsWith(LKFilter.ToLower)).Take(XperiosViewModel.LookupTakeNo)
 
-                    Return VMLK.Where(Function(x) x.IsArchived = False AndAlso x.EmailSignature.ToLower.StartsWith(LKFilter.ToLower)).Take(XperiosViewModel.LookupTakeNo)
+                    Return VMLK.Where(Function(x) x.Archive = False AndAlso x.EmailSignature.ToLower.StartsWith(LKFilter.ToLower)).Take(XperiosViewModel.LookupTakeNo)
                 End If
 
             Catch ex As Exception
@@ -103,7 +103,7 @@ Public Class LKUserViewModelCollection
 
     Public Overrides Async Function SetSelectedAsync(ByVal Index As System.Int32) As Task
         If Index = -1 Then
-            Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.IsArchived = False).FirstOrDefault)
+            Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.Archive = False).FirstOrDefault)
         Else
             Await SetCurrentLKViewModelAsync(VMFilteredLK(Index))
         End If

@@ -37,7 +37,7 @@ Public Class LKVisionObservationQuestionViewModelCollection
                                 ' Archived items are kept only when IncludeArchive is set, and at
                                 ' most LookupTakeNo items are returned.
                                 Return fltList.
-                                    Where(Function(x) x.Archived = False).
+                                    Where(Function(x) x.Archive = False).
                                     Take(XperiosViewModel.LookupTakeNo)
 
                             End If
@@ -50,7 +50,7 @@ Public Class LKVisionObservationQuestionViewModelCollection
                                     Take(XperiosViewModel.LookupTakeNo)
                             Else
                                 Return VMLK.
-                                    Where(Function(x) x.VisionObservationQuestionDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso x.Archived = False).
+                                    Where(Function(x) x.VisionObservationQuestionDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso x.Archive = False).
                                     Take(XperiosViewModel.LookupTakeNo)
                             End If
                         End If
@@ -141,7 +141,7 @@ Public Class LKVisionObservationQuestionViewModelCollection
     Public Overrides Async Function SetSelectedAsync(Index As Integer) As Task
 
         If Index = -1 Then
-            Await Me.SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(f) f.Selected).FirstOrDefault)
+            Await Me.SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(f) f.ShowItem).FirstOrDefault)
 
         Else
             ' Index counts positions in the filtered, limited sequence, not in VMLK.

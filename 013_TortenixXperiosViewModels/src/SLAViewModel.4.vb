@@ -446,10 +446,13 @@ Partial Public Class SLAViewModel
             End Select
         End Get
     End Property
-    ''' <summary>
-    ''' Archive has a label and a visibility rule but no value property in this part, so these
-    ''' two are the only members keyed "ContactID_Archive".
-    ''' </summary>
+    <VSEditor("", "Archive")>
+    Public ReadOnly Property ContactID_Archive As Boolean
+        Get
+            If Bootstrapper.IsDesignMode Then Return 0
+            Return ContactID_ContactLK?.Archive
+        End Get
+    End Property
     Public ReadOnly Property ContactID_Archive_Label As String
         Get
             Dim result As String = ""

@@ -99,19 +99,19 @@ Partial Public Class SchoolViewModel
 				' is loaded at most once.
 				If ActivityPlanViewModelCollection.SLALoaded.Contains(SchoolID) = False Then
 					lvResult = Await ActivityPlanViewModelCollection.LoadSLAsAsync(SchoolID)
-					' With no academic year chosen, the SLA whose CustomerNo matches the current
+					' With no academic year chosen, the SLA whose academic year number matches the current
 					' academic year number is selected. If none matches, Nothing is passed.
 					If ActivityPlanViewModelCollection.AcademicYear = Nothing Then
-						Await ActivityPlanViewModelCollection.SLAViewModelCollection.SetCurrentListItemAsync(ActivityPlanViewModelCollection.SLAViewModelCollection.VmList.Where(Function(lpItem) (lpItem.CustomerNo = XperiosViewModel.CurrentAcademicYearNo.ToString())).FirstOrDefault)
+						Await ActivityPlanViewModelCollection.SLAViewModelCollection.SetCurrentListItemAsync(ActivityPlanViewModelCollection.SLAViewModelCollection.VmList.Where(Function(lpItem) (lpItem.AcademicYear_AcademicYearNo = XperiosViewModel.CurrentAcademicYearNo)).FirstOrDefault)
 					Else
-						Await ActivityPlanViewModelCollection.SLAViewModelCollection.SetCurrentListItemAsync(ActivityPlanViewModelCollection.SLAViewModelCollection.VmList.Where(Function(lpItem) (lpItem.Guid = ActivityPlanViewModelCollection.AcademicYear)).FirstOrDefault)
+						Await ActivityPlanViewModelCollection.SLAViewModelCollection.SetCurrentListItemAsync(ActivityPlanViewModelCollection.SLAViewModelCollection.VmList.Where(Function(lpItem) (lpItem.AcademicYear = ActivityPlanViewModelCollection.AcademicYear)).FirstOrDefault)
 					End If
 				Else
 					ActivityPlanViewModelCollection.SLAViewModelCollection.RefreshCollectionList(SetCurrentRecordEnum.ChildViewModel)
 					If ActivityPlanViewModelCollection.AcademicYear = Nothing Then
-						Await ActivityPlanViewModelCollection.SLAViewModelCollection.SetCurrentListItemAsync(ActivityPlanViewModelCollection.SLAViewModelCollection.VmList.Where(Function(lpItem) (lpItem.CustomerNo = XperiosViewModel.CurrentAcademicYearNo.ToString())).FirstOrDefault)
+						Await ActivityPlanViewModelCollection.SLAViewModelCollection.SetCurrentListItemAsync(ActivityPlanViewModelCollection.SLAViewModelCollection.VmList.Where(Function(lpItem) (lpItem.AcademicYear_AcademicYearNo = XperiosViewModel.CurrentAcademicYearNo)).FirstOrDefault)
 					Else
-						Await ActivityPlanViewModelCollection.SLAViewModelCollection.SetCurrentListItemAsync(ActivityPlanViewModelCollection.SLAViewModelCollection.VmList.Where(Function(lpItem) (lpItem.Guid = ActivityPlanViewModelCollection.AcademicYear)).FirstOrDefault)
+						Await ActivityPlanViewModelCollection.SLAViewModelCollection.SetCurrentListItemAsync(ActivityPlanViewModelCollection.SLAViewModelCollection.VmList.Where(Function(lpItem) (lpItem.AcademicYear = ActivityPlanViewModelCollection.AcademicYear)).FirstOrDefault)
 					End If
 				End If
 				PupilActivityViewModelCollection.OnPupilActivityListTab = False

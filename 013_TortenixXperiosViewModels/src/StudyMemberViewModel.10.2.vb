@@ -113,7 +113,7 @@ Partial Public Class StudyMemberViewModel
                     ' The load runs on the thread pool and is not awaited, so this getter
                     ' returns whatever instance is cached right now. Callers that need the
                     ' loaded fields await EnsureInvoiceTransID_DLInvoiceLKLoadedAsync instead.
-                    Task.Run(Async Function() Await m_InvoiceTransID_DLInvoiceLK.EnsureLoadedAsync)
+                    Task.Run(AddressOf EnsureInvoiceTransID_DLInvoiceLKLoadedAsync)
                 End If
             Else
                 ' Dropping the cache when there is no ID keeps a cleared InvoiceTransID from

@@ -36,7 +36,8 @@ Partial Public Class StudyMemberViewModel
 
 
 	Public Async Function SaveAsync() As Task(Of ServerReplyContext) Implements ITaskPanelViewModel.SaveAsync
-		Return Await SaveStudyMemberAsync()
+		Await SaveStudyMemberAsync()
+		Return New ServerReplyContext
 	End Function
 
 	''' <summary>

@@ -18,39 +18,6 @@ Partial Public Class StudyMemberViewModel
         End Get
     End Property
 
-    ''' <summary>
-    ''' Loads the previous enrolment record for the current PreviousStudyMember key. It returns at
-    ''' once when the cache already matches the key or there is no key.
-    ''' </summary>
-    Public Async Function EnsurePreviousStudyMember_StudyMemberLKLoadedAsync() As Task
-        ' The ID test is reached only after both null checks, so a nullable comparison never
-        ' decides this branch.
-        If m_PreviousStudyMember_StudyMemberLK IsNot Nothing AndAlso
-            PreviousStudyMember IsNot Nothing AndAlso
-            m_PreviousStudyMember_StudyMemberLK.ID = PreviousStudyMember Then
-            Return
-        End If
-        If PreviousStudyMember Is Nothing Then
-            Return
-        End If
-        ' The checks are repeated inside the task because PreviousStudyMember may change between
-        ' the outer check and the moment the task runs. If the key became Nothing in that time,
-        ' the cache is cleared instead of loaded.
-        Await Task.Run(
-            Async Function()
-                If m_PreviousStudyMember_StudyMemberLK IsNot Nothing AndAlso
-                 PreviousStudyMember IsNot Nothing AndAlso
-                 m_PreviousStudyMember_StudyMemberLK.ID = PreviousStudyMember Then
-                    Return
-                End If
-                If PreviousStudyMember Is Nothing Then
-                    m_PreviousStudyMember_StudyMemberLK = Nothing
-                    Return
-                End If
-                Await Bootstrapper.Session.LoadAsync(Of LKStudyMemberModel)(m_PreviousStudyMember_StudyMemberLK, PreviousStudyMember)
-            End Function
-        )
-    End Function
     Public Property PreviousStudyMember_StudyMemberLK As LKStudyMemberViewModel
         Get
             ' This getter starts the load on a background task and does not wait for it. It
@@ -59,7 +26,7 @@ Partial Public Class StudyMemberViewModel
             ' start such a load.
             If PreviousStudyMember IsNot Nothing AndAlso ((m_PreviousStudyMember_StudyMemberLK Is Nothing) OrElse (m_PreviousStudyMember_StudyMemberLK.ID <> PreviousStudyMember)) Then Task.Run(
                 Async Function()
-                    Await EnsurePreviousStudyMember_StudyMemberLKLoadedAsync()
+                    Await LoadPreviousStudyMember_StudyMemberLKAsync()
                 End Function
             )
             ' Reading the getter when the key is Nothing clears the cache as a side effect, so a

@@ -16,7 +16,7 @@ Partial Public Class TeacherPayClaimViewModelCollection
             Dim r = Await DP.TeacherPayClaimLookupByPayScaleAsync(PayScale)
             If Not r.Success Then Return r.ToServerReplyContext
             For Each m In r.ModelList
-                If ClearList OrElse VmList.Any(Function(x) x.LKTeacherPayClaimIDString = m.LKTeacherPayClaimIDString) = False Then Await New TeacherPayClaimViewModel(Me, True, Nothing, New LKTeacherPayClaimViewModel With {.LKTeacherPayClaimModel = m}, False).InitialiseDataloadAsync
+                If ClearList OrElse VmList.Any(Function(x) x.TeacherPayClaim = m.TeacherPayClaim) = False Then Await New TeacherPayClaimViewModel(Me, True, Nothing, New LKTeacherPayClaimViewModel With {.LKTeacherPayClaimModel = m}, False).InitialiseDataloadAsync
             Next
         End Using
         Return New ServerReplyContext
@@ -28,7 +28,7 @@ Public Async Function GetLookupByTaskResultAsync(TaskResult As Guid, Optional Cl
             Dim r = Await DP.TeacherPayClaimLookupByTaskResultAsync(TaskResult)
             If Not r.Success Then Return r.ToServerReplyContext
             For Each m In r.ModelList
-                If ClearList OrElse VmList.Any(Function(x) x.LKTeacherPayClaimIDString = m.LKTeacherPayClaimIDString) = False Then Await New TeacherPayClaimViewModel(Me, True, Nothing, New LKTeacherPayClaimViewModel With {.LKTeacherPayClaimModel = m}, False).InitialiseDataloadAsync
+                If ClearList OrElse VmList.Any(Function(x) x.TeacherPayClaim = m.TeacherPayClaim) = False Then Await New TeacherPayClaimViewModel(Me, True, Nothing, New LKTeacherPayClaimViewModel With {.LKTeacherPayClaimModel = m}, False).InitialiseDataloadAsync
             Next
         End Using
         Return New ServerReplyContext
@@ -40,7 +40,7 @@ Public Async Function GetLookupByTeacherIDAsync(TeacherID As Guid, Optional Clea
             Dim r = Await DP.TeacherPayClaimLookupByTeacherIDAsync(TeacherID)
             If Not r.Success Then Return r.ToServerReplyContext
             For Each m In r.ModelList
-                If ClearList OrElse VmList.Any(Function(x) x.LKTeacherPayClaimIDString = m.LKTeacherPayClaimIDString) = False Then Await New TeacherPayClaimViewModel(Me, True, Nothing, New LKTeacherPayClaimViewModel With {.LKTeacherPayClaimModel = m}, False).InitialiseDataloadAsync
+                If ClearList OrElse VmList.Any(Function(x) x.TeacherPayClaim = m.TeacherPayClaim) = False Then Await New TeacherPayClaimViewModel(Me, True, Nothing, New LKTeacherPayClaimViewModel With {.LKTeacherPayClaimModel = m}, False).InitialiseDataloadAsync
             Next
         End Using
         Return New ServerReplyContext
@@ -52,7 +52,7 @@ Public Async Function GetLookupByTeacherContractAsync(TeacherContract As Guid, O
             Dim r = Await DP.TeacherPayClaimLookupByTeacherContractAsync(TeacherContract)
             If Not r.Success Then Return r.ToServerReplyContext
             For Each m In r.ModelList
-                If ClearList OrElse VmList.Any(Function(x) x.LKTeacherPayClaimIDString = m.LKTeacherPayClaimIDString) = False Then Await New TeacherPayClaimViewModel(Me, True, Nothing, New LKTeacherPayClaimViewModel With {.LKTeacherPayClaimModel = m}, False).InitialiseDataloadAsync
+                If ClearList OrElse VmList.Any(Function(x) x.TeacherPayClaim = m.TeacherPayClaim) = False Then Await New TeacherPayClaimViewModel(Me, True, Nothing, New LKTeacherPayClaimViewModel With {.LKTeacherPayClaimModel = m}, False).InitialiseDataloadAsync
             Next
         End Using
         Return New ServerReplyContext

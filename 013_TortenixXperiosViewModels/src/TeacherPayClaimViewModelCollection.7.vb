@@ -31,7 +31,7 @@ Partial Public Class TeacherPayClaimViewModelCollection
   Public Async Function LoadDependantListAsync(ItemList As List(Of Models.TeacherPayClaimModel)) As Task
     For Each t As Models.TeacherPayClaimModel In ItemList
       ' A claim already listed gets its model replaced, so it is not duplicated.
-      Dim vm As TeacherPayClaimViewModel = VmList.Where(Function (e) e.identity = t.Id).FirstOrDefault
+      Dim vm As TeacherPayClaimViewModel = VmList.Where(Function (e) e.TeacherPayClaim = t.TeacherPayClaim).FirstOrDefault
       If vm Is Nothing Then
         vm = New TeacherPayClaimViewModel(Me, True, t, Nothing, False)
       Else

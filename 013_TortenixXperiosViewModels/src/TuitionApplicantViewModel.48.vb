@@ -509,6 +509,28 @@ Public Partial Class TuitionApplicantViewModel
         End Select
 
     End Function
+
+    ' Only non-archived tuition rates (direct "D" or indirect "S") are offered.
+    Private Function LookupFilterLKActivityRate(x As ILKActivityRateViewModel) As Boolean
+        Return Not x.Archive AndAlso (x.ActivityRateType = "D" OrElse x.ActivityRateType = "S")
+    End Function
+
+    ' Only non-archived remissions whose category group holds the tuition's category are offered.
+    Private Function LookupFilterLKCentreRemission(x As ILKRemissionViewModel) As Boolean
+        Return Not x.Archive AndAlso (x.ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.CentreTuition) <> 0
+    End Function
+
+    Private Function LookupFilterLKSchoolRemission(x As ILKRemissionViewModel) As Boolean
+        Return Not x.Archive AndAlso (x.ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.SchoolTuition) <> 0
+    End Function
+
+    Private Function LookupFilterLKHomeRemission(x As ILKRemissionViewModel) As Boolean
+        Return Not x.Archive AndAlso (x.ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.HomeTuition) <> 0
+    End Function
+
+    Private Function LookupFilterLKSubsidy(x As ILKSubsidyViewModel) As Boolean
+        Return Not x.Archive
+    End Function
 #End Region
 
     Public Overrides ReadOnly Property DepositAmt_Visible As Boolean
@@ -535,7 +557,7 @@ Public Partial Class TuitionApplicantViewModel
 
     Protected Friend Overrides Async Function CalculateValuesAsync(AcademicYearTerm As Guid?) As Task(Of ServerObjectReplyContext(Of CalculationOutput))
 
-        Dim srpRetVal = Await MyBase.CalculateValuesAsync(AcademicYearTerm)
+        Dim srpRetVal As New ServerObjectReplyContext(Of CalculationOutput)
 
         Return srpRetVal
 

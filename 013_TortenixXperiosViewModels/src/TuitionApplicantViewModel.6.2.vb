@@ -59,10 +59,10 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case PrimaryKeyState.Undefined
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
                             ' Because a missing invoice line is coalesced to 0, this test cannot
                             ' tell "no invoice line" from "paid nothing". Both hide the field in
-                            ' Undefined mode.
+                            ' View mode.
                             If Me.Term1InvoiceLineID_PaidValue = 0 Then
                                 Return False
                             End If
@@ -94,7 +94,7 @@ Partial Public Class TuitionApplicantViewModel
     ''' result is discarded.
     ''' </summary>
     Public Async Function EnsureHireID_HireLKLoadedAsync() As Task
-        Await HireID_HireLKAsync ' ensure the property is populated without needing to call it. This can be used within a LoadValidateCode target
+        Await GetHireID_HireLKAsync() ' ensure the property is populated without needing to call it. This can be used within a LoadValidateCode target
     End Function
 
     <VSEditor("tblHire", "ApplicationDateTime")>
@@ -114,7 +114,7 @@ Partial Public Class TuitionApplicantViewModel
             Dim [nothing] As String = ""
             ' The date fields use CurrentUICulture, so month abbreviations follow the UI language.
             ' "dd-MMM-yy" gives a two-digit day, an abbreviated month name and a two-digit year.
-            ' When the field is shown outside Undefined mode with no hire loaded, the MinValue
+            ' When the field is shown outside View mode with no hire loaded, the MinValue
             ' fallback is formatted like any other date.
             If Not UserGetFormattedValue("HireID_ApplicationDateTime", [nothing]) Then [nothing] = String.Format(System.Threading.Thread.CurrentThread.CurrentUICulture, "{0:dd-MMM-yy}", HireID_ApplicationDateTime)
             Return [nothing]
@@ -136,9 +136,9 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case PrimaryKeyState.Undefined
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
                             ' Comparing against MinValue detects the fallback above. A stored
-                            ' value equal to MinValue would also be hidden in Undefined mode.
+                            ' value equal to MinValue would also be hidden in View mode.
                             If Me.HireID_ApplicationDateTime = DateTime.MinValue Then
                                 Return False
                             End If
@@ -191,7 +191,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case PrimaryKeyState.Undefined
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
                             If Me.HireID_OfferDate Is Nothing Then
                                 Return False
                             End If
@@ -242,7 +242,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case PrimaryKeyState.Undefined
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
                             If Me.HireID_AcceptedDate Is Nothing Then
                                 Return False
                             End If
@@ -292,7 +292,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case PrimaryKeyState.Undefined
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
                             If Me.HireID_FinishDate Is Nothing Then
                                 Return False
                             End If
@@ -342,7 +342,7 @@ Partial Public Class TuitionApplicantViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case PrimaryKeyState.Undefined
+                        Case TortenixCoreEnums.ViewModeEnum.ViewMode
                             If Me.HireID_StartDate Is Nothing Then
                                 Return False
                             End If
@@ -390,23 +390,6 @@ Partial Public Class TuitionApplicantViewModel
         End Get
     End Property
 
-    <VSEditor("tblHire", "LedgerCode")>
-    Public ReadOnly Property HireID_LedgerCode() As System.Nullable(Of System.Guid)
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return Guid.Parse("00000000-0000-0000-0000-000000000000")
-            End If
-            ' The value is Nothing when there is no hire or no ledger code.
-            Return HireID_HireLK?.LedgerCode
-        End Get
-    End Property
 
-    Public ReadOnly Property HireID_LedgerCode_Label As String
-        Get
-            Dim dsc As String = ""
-            If Not UserGetLabelDsc("HireID_LedgerCode", dsc) Then dsc = XperiosLanguage.GetLanguageString("LedgerCode", "Ledger Code")
-            Return dsc
-        End Get
-    End Property
 
 End Class

@@ -47,9 +47,9 @@ Partial Public Class TuitionApplicantViewModelCollection
 
             For Each Model As LKTuitionApplicantModel In Reply.ModelList
 
-                ' When appending, an applicant whose UID is already shown is skipped, so
+                ' When appending, an applicant whose ID is already shown is skipped, so
                 ' repeated loads don't list them twice. After a clear, this check is not made.
-                If ClearList = False AndAlso Me.VmList.Any(Function(ByVal Row As IPupilActivityViewModel) Row.Model.UID = Model.UID) Then Continue For
+                If ClearList = False AndAlso Me.VmList.Any(Function(ByVal Row As IPupilActivityViewModel) Row.ID = Model.ID) Then Continue For
 
                 Await New TuitionApplicantViewModel(Me, True, Nothing, New LKTuitionApplicantViewModel With {.LKTuitionApplicantModel = Model}, False).InitialiseDataloadAsync()
 
@@ -72,7 +72,7 @@ Partial Public Class TuitionApplicantViewModelCollection
 
             For Each Model As LKTuitionApplicantModel In Reply.ModelList
 
-                If ClearList = False AndAlso Me.VmList.Any(Function(ByVal Row As IPupilActivityViewModel) Row.Model.UID = Model.UID) Then Continue For
+                If ClearList = False AndAlso Me.VmList.Any(Function(ByVal Row As IPupilActivityViewModel) Row.ID = Model.ID) Then Continue For
 
                 Await New TuitionApplicantViewModel(Me, True, Nothing, New LKTuitionApplicantViewModel With {.LKTuitionApplicantModel = Model}, False).InitialiseDataloadAsync()
 
@@ -95,7 +95,7 @@ Partial Public Class TuitionApplicantViewModelCollection
 
             For Each Model As LKTuitionApplicantModel In Reply.ModelList
 
-                If ClearList = False AndAlso Me.VmList.Any(Function(ByVal Row As IPupilActivityViewModel) Row.Model.UID = Model.UID) Then Continue For
+                If ClearList = False AndAlso Me.VmList.Any(Function(ByVal Row As IPupilActivityViewModel) Row.ID = Model.ID) Then Continue For
 
                 Await New TuitionApplicantViewModel(Me, True, Nothing, New LKTuitionApplicantViewModel With {.LKTuitionApplicantModel = Model}, False).InitialiseDataloadAsync()
 

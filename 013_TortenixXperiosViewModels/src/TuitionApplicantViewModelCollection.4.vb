@@ -23,7 +23,7 @@ Partial Public Class TuitionApplicantViewModelCollection
             For Each loModel In loResults.ModelList
                 ' This check runs only when appending. After a clear, a key that appears twice in
                 ' one reply is processed twice.
-                If ClearList = False AndAlso VmList.Any(Function(p) p.ModelID = loModel.PrimaryKey) = True Then Continue For
+                If ClearList = False AndAlso VmList.Any(Function(p) p.ID = loModel.ID) = True Then Continue For
                 Dim loVm As New TuitionApplicantViewModel(Me, True, Nothing, New LKTuitionApplicantViewModel With {.LKTuitionApplicantModel = loModel}, False)
                 ' Entries are awaited one at a time, in the order the server returned them.
                 Await loVm.InitialiseDataloadAsync()
@@ -49,7 +49,7 @@ Partial Public Class TuitionApplicantViewModelCollection
             If loResults.Success = False Then Return loResults.ToServerReplyContext
 
             For Each loModel In loResults.ModelList
-                If ClearList = False AndAlso VmList.Any(Function(p) p.ModelID = loModel.PrimaryKey) = True Then Continue For
+                If ClearList = False AndAlso VmList.Any(Function(p) p.ID = loModel.ID) = True Then Continue For
                 Dim loVm As New TuitionApplicantViewModel(Me, True, Nothing, New LKTuitionApplicantViewModel With {.LKTuitionApplicantModel = loModel}, False)
                 Await loVm.InitialiseDataloadAsync()
 
@@ -73,7 +73,7 @@ Partial Public Class TuitionApplicantViewModelCollection
             If loResults.Success = False Then Return loResults.ToServerReplyContext
 
             For Each loModel In loResults.ModelList
-                If ClearList = False AndAlso VmList.Any(Function(p) p.ModelID = loModel.PrimaryKey) = True Then Continue For
+                If ClearList = False AndAlso VmList.Any(Function(p) p.ID = loModel.ID) = True Then Continue For
                 Dim loVm As New TuitionApplicantViewModel(Me, True, Nothing, New LKTuitionApplicantViewModel With {.LKTuitionApplicantModel = loModel}, False)
                 Await loVm.InitialiseDataloadAsync()
 
@@ -97,7 +97,7 @@ Partial Public Class TuitionApplicantViewModelCollection
             If loResults.Success = False Then Return loResults.ToServerReplyContext
 
             For Each loModel In loResults.ModelList
-                If ClearList = False AndAlso VmList.Any(Function(p) p.ModelID = loModel.PrimaryKey) = True Then Continue For
+                If ClearList = False AndAlso VmList.Any(Function(p) p.ID = loModel.ID) = True Then Continue For
                 Dim loVm As New TuitionApplicantViewModel(Me, True, Nothing, New LKTuitionApplicantViewModel With {.LKTuitionApplicantModel = loModel}, False)
                 Await loVm.InitialiseDataloadAsync()
 

@@ -36,7 +36,7 @@ Partial Public Class TuitionApplicantViewModelCollection
                 ' and 50 returned costs up to 10,000 comparisons.
                 If Not ClearList Then
                     If Me.VmList.Any(Function(vm)
-                                         Return vm.Model.UniqueID = tm.UniqueID
+                                         Return vm.ID = tm.ID
                                      End Function) Then
                         Continue For
                     End If
@@ -80,7 +80,7 @@ Partial Public Class TuitionApplicantViewModelCollection
                 ' Duplicates are skipped only when appending, as in the gender lookup.
                 If Not ClearList Then
                     If Me.VmList.Any(Function(vm)
-                                         Return vm.Model.UniqueID = tm.UniqueID
+                                         Return vm.ID = tm.ID
                                      End Function) Then
                         Continue For
                     End If
@@ -121,7 +121,7 @@ Partial Public Class TuitionApplicantViewModelCollection
                 ' Duplicates are skipped only when appending, as in the gender lookup.
                 If Not ClearList Then
                     If Me.VmList.Any(Function(vm)
-                                         Return vm.Model.UniqueID = tm.UniqueID
+                                         Return vm.ID = tm.ID
                                      End Function) Then
                         Continue For
                     End If
@@ -162,7 +162,7 @@ Partial Public Class TuitionApplicantViewModelCollection
                 ' Duplicates are skipped only when appending, as in the gender lookup.
                 If Not ClearList Then
                     If Me.VmList.Any(Function(vm)
-                                         Return vm.Model.UniqueID = tm.UniqueID
+                                         Return vm.ID = tm.ID
                                      End Function) Then
                         Continue For
                     End If

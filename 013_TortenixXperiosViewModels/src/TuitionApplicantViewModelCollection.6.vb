@@ -20,7 +20,7 @@ Partial Public Class TuitionApplicantViewModelCollection
       For Each LKModel In ReplyContext.ModelList
         ' After a clear the list starts empty, so the ID check is skipped. When adding, each reply
         ' item scans the whole list.
-        If ClearList OrElse Not VmList.Any(Function(ListVM As IPupilActivityViewModel) ListVM.IDAsGuid() = LKModel.ID) Then
+        If ClearList OrElse Not VmList.Any(Function(ListVM As IPupilActivityViewModel) ListVM.ID = LKModel.ID) Then
           ' Each item is awaited in turn, in reply order, while the proxy is still open.
           Await New TuitionApplicantViewModel(Me, True, Nothing, New LKTuitionApplicantViewModel With {.LKTuitionApplicantModel = LKModel}, False).InitialiseDataloadAsync()
         End If
@@ -38,7 +38,7 @@ Partial Public Class TuitionApplicantViewModelCollection
       Dim ReplyContext As ServerLKModelListReplyContext(Of LKTuitionApplicantModel) = Await Proxy.TuitionApplicantLookupByProspectusItemAsync(ProspectusItem)
       If Not ReplyContext.Success Then Return ReplyContext.ToServerReplyContext
       For Each LKModel In ReplyContext.ModelList
-        If ClearList OrElse Not VmList.Any(Function(ListVM As IPupilActivityViewModel) ListVM.IDAsGuid() = LKModel.ID) Then
+        If ClearList OrElse Not VmList.Any(Function(ListVM As IPupilActivityViewModel) ListVM.ID = LKModel.ID) Then
           Await New TuitionApplicantViewModel(Me, True, Nothing, New LKTuitionApplicantViewModel With {.LKTuitionApplicantModel = LKModel}, False).InitialiseDataloadAsync()
         End If
       Next
@@ -55,7 +55,7 @@ Partial Public Class TuitionApplicantViewModelCollection
       Dim ReplyContext As ServerLKModelListReplyContext(Of LKTuitionApplicantModel) = Await Proxy.TuitionApplicantLookupByPupilIDAsync(PupilID)
       If Not ReplyContext.Success Then Return ReplyContext.ToServerReplyContext
       For Each LKModel In ReplyContext.ModelList
-        If ClearList OrElse Not VmList.Any(Function(ListVM As IPupilActivityViewModel) ListVM.IDAsGuid() = LKModel.ID) Then
+        If ClearList OrElse Not VmList.Any(Function(ListVM As IPupilActivityViewModel) ListVM.ID = LKModel.ID) Then
           Await New TuitionApplicantViewModel(Me, True, Nothing, New LKTuitionApplicantViewModel With {.LKTuitionApplicantModel = LKModel}, False).InitialiseDataloadAsync()
         End If
       Next
@@ -72,7 +72,7 @@ Partial Public Class TuitionApplicantViewModelCollection
       Dim ReplyContext As ServerLKModelListReplyContext(Of LKTuitionApplicantModel) = Await Proxy.TuitionApplicantLookupByRemissionAsync(Remission)
       If Not ReplyContext.Success Then Return ReplyContext.ToServerReplyContext
       For Each LKModel In ReplyContext.ModelList
-        If ClearList OrElse Not VmList.Any(Function(ListVM As IPupilActivityViewModel) ListVM.IDAsGuid() = LKModel.ID) Then
+        If ClearList OrElse Not VmList.Any(Function(ListVM As IPupilActivityViewModel) ListVM.ID = LKModel.ID) Then
           Await New TuitionApplicantViewModel(Me, True, Nothing, New LKTuitionApplicantViewModel With {.LKTuitionApplicantModel = LKModel}, False).InitialiseDataloadAsync()
         End If
       Next

@@ -34,8 +34,8 @@ Partial Public Class TuitionApplicantViewModelCollection
                         Continue For
                     End If
 
-                    Dim vm As New TuitionApplicantViewModel(OwnerBaseViewModel:=Me,
-                                                            DataIn:=New LKTuitionApplicantViewModel With {.LKTuitionApplicantModel = m})
+                    Dim vm As New TuitionApplicantViewModel(Me, True, Nothing,
+                                                            New LKTuitionApplicantViewModel With {.LKTuitionApplicantModel = m})
                     ' View models load one at a time, so each applicant waits for the one before
                     ' it to finish.
                     Await vm.InitialiseDataloadAsync()
@@ -67,8 +67,8 @@ Partial Public Class TuitionApplicantViewModelCollection
                         Continue For
                     End If
 
-                    Dim vm As New TuitionApplicantViewModel(OwnerBaseViewModel:=Me,
-                                                            DataIn:=New LKTuitionApplicantViewModel With {.LKTuitionApplicantModel = m})
+                    Dim vm As New TuitionApplicantViewModel(Me, True, Nothing,
+                                                            New LKTuitionApplicantViewModel With {.LKTuitionApplicantModel = m})
                     Await vm.InitialiseDataloadAsync()
                 Next
             Else
@@ -98,8 +98,8 @@ Partial Public Class TuitionApplicantViewModelCollection
                         Continue For
                     End If
 
-                    Dim vm As New TuitionApplicantViewModel(OwnerBaseViewModel:=Me,
-                                                            DataIn:=New LKTuitionApplicantViewModel With {.LKTuitionApplicantModel = m})
+                    Dim vm As New TuitionApplicantViewModel(Me, True, Nothing,
+                                                            New LKTuitionApplicantViewModel With {.LKTuitionApplicantModel = m})
                     Await vm.InitialiseDataloadAsync()
                 Next
             Else
@@ -124,8 +124,8 @@ Partial Public Class TuitionApplicantViewModelCollection
 
             If sr.Success Then
                 For Each m As LKTuitionApplicantModel In sr.ModelList
-                    Dim vm As New TuitionApplicantViewModel(OwnerBaseViewModel:=Me,
-                                                            DataIn:=New LKTuitionApplicantViewModel With {.LKTuitionApplicantModel = m})
+                    Dim vm As New TuitionApplicantViewModel(Me, True, Nothing,
+                                                            New LKTuitionApplicantViewModel With {.LKTuitionApplicantModel = m})
                     Await vm.InitialiseDataloadAsync()
                 Next
             Else

@@ -695,41 +695,41 @@ Partial Public Class TuitionInviteViewModel
                 ' this order whatever their flag values. For example, a group holding Exams
                 ' and CentreTuition gives "Centre Tuition And Exams". Bits that match none of
                 ' these members add nothing, and a group of 0 gives an empty string.
-                If (Me.HireRemission_ServiceTypeCategoryGroup And TortenixEnum.ServiceTypeGroupEnum.CentreTuition) Then
+                If (Me.HireRemission_ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.CentreTuition) Then
                     ' The separator is added only when a name is already written, so a single
                     ' category never starts with " And ".
                     If Result <> "" Then Result += " And "
                     Result += "Centre Tuition"
                 End If
-                If (Me.HireRemission_ServiceTypeCategoryGroup And TortenixEnum.ServiceTypeGroupEnum.Exams) Then
+                If (Me.HireRemission_ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.Exams) Then
                     If Result <> "" Then Result += " And "
                     Result += "Exams"
                 End If
-                If (Me.HireRemission_ServiceTypeCategoryGroup And TortenixEnum.ServiceTypeGroupEnum.ResourceHire) Then
+                If (Me.HireRemission_ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.ResourceHire) Then
                     If Result <> "" Then Result += " And "
                     Result += "Resource Hire"
                 End If
-                If (Me.HireRemission_ServiceTypeCategoryGroup And TortenixEnum.ServiceTypeGroupEnum.SchoolTuition) Then
+                If (Me.HireRemission_ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.SchoolTuition) Then
                     If Result <> "" Then Result += " And "
                     Result += "School Tuition"
                 End If
-                If (Me.HireRemission_ServiceTypeCategoryGroup And TortenixEnum.ServiceTypeGroupEnum.Studies) Then
+                If (Me.HireRemission_ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.Studies) Then
                     If Result <> "" Then Result += " And "
                     Result += "Studies"
                 End If
-                If (Me.HireRemission_ServiceTypeCategoryGroup And TortenixEnum.ServiceTypeGroupEnum.Auditions) Then
+                If (Me.HireRemission_ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.Auditions) Then
                     If Result <> "" Then Result += " And "
                     Result += "Auditions"
                 End If
-                If (Me.HireRemission_ServiceTypeCategoryGroup And TortenixEnum.ServiceTypeGroupEnum.HomeTuition) Then
+                If (Me.HireRemission_ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.HomeTuition) Then
                     If Result <> "" Then Result += " And "
                     Result += "HomeTuition"
                 End If
-                If (Me.HireRemission_ServiceTypeCategoryGroup And TortenixEnum.ServiceTypeGroupEnum.Events) Then
+                If (Me.HireRemission_ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.Events) Then
                     If Result <> "" Then Result += " And "
                     Result += "Events"
                 End If
-                If (Me.HireRemission_ServiceTypeCategoryGroup And TortenixEnum.ServiceTypeGroupEnum.GroupMembership) Then
+                If (Me.HireRemission_ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.GroupMembership) Then
                     If Result <> "" Then Result += " And "
                     Result += "Group Membership"
                 End If

@@ -55,6 +55,14 @@ Public Class ActivityPlanViewModelCollection
     Public Property ScheduleType As ScheduleTypeEnum = ScheduleTypeEnum.Pupil
 
     ''' <summary>
+    ''' The venue whose plans are listed (set by GetActivityPlanLookupsForVenueAsync); its
+    ''' diary entries are written under this contact category and location.
+    ''' </summary>
+    Public Property ControllingVenueID As Guid
+    Public Property ControllingVenueName As String
+    Public Property ControllingVenueContactCategory As Integer
+
+    ''' <summary>
     ''' The terms of every academic year, loaded with the lookups; the plan years look up their
     ''' terms here by TermNo.
     ''' </summary>
@@ -119,6 +127,9 @@ Public Class ActivityPlanViewModelCollection
     ''' </summary>
     Public Async Function GetActivityPlanLookupsForVenueAsync(VenueID As Guid, VenueName As String, ContactCategory As Integer) As Task(Of ServerReplyContext)
         ScheduleType = ScheduleTypeEnum.Venue
+        ControllingVenueID = VenueID
+        ControllingVenueName = VenueName
+        ControllingVenueContactCategory = ContactCategory
         Await LoadLookups()
         Dim reply = Await New ActivityPlanProxy().ActivityPlanLookupByVenueIDAsync(VenueID, False)
         If reply.Success Then

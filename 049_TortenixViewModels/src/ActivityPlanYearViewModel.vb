@@ -2313,9 +2313,9 @@ Partial Public Class ActivityPlanYearViewModel
             UnAvailableTimes.Add(TeacherID.Value, New List(Of PupilActivityWB.UnAvailable))
         End If
         Dim sc As New Schedule
-        ' The academic year, terms and venue all come from the owning plan's collection, so
+        ' The terms and venue come from the owning plan's collection, so
         ' ActivityPlanViewModel.ParentCollection must be set.
-        Dim SCRC As ServerReplyContext = sc.CreateDiary(Me.ActivityPlanViewModel, Me, ActivityPlanViewModel.ParentCollection.LKAcademicYearViewModel,
+        Dim SCRC As ServerReplyContext = sc.CreateDiary(Me.ActivityPlanViewModel, Me, Me.AcademicYear_AcademicYearLK,
                                    ActivityPlanViewModel.ParentCollection.LKAcademicYearTermModelList,
                                     ActivityPlanViewModel.ParentCollection.ControllingVenueContactCategory, ScheduledTime, Duration,
                                     Guid.Empty, ActivityPlanViewModel.ParentCollection.ControllingVenueName, "", SessionList, DayList, UnAvailableTimes, selectedtimes)

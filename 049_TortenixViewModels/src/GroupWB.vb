@@ -167,7 +167,7 @@ Public Class GroupWB
             End If
 
             ' Only the first service type of the Groups category is used.
-            Item = ServiceTypePart.ModelList.Where(Function(x) x.ServiceTypeCategory = ServiceTypeCategory.Groups).FirstOrDefault
+            Item = ServiceTypePart.ModelList.Where(Function(x) x.ServiceTypeCategory = ServiceTypeCategoryEnum.GroupMembership).FirstOrDefault
             If Item IsNot Nothing Then
                 Parent.GroupServiceType = Item.ServiceType
             Else
@@ -1056,7 +1056,7 @@ Public Class GroupWB
             ' The line points back to the billing record saved above through SourceID and
             ' SourceType.
             LineRec.SourceID = GroupMemberBillingID
-            LineRec.SourceType = InvoiceLineSource.GroupMemberBilling
+            LineRec.SourceType = TortenixEnums.SourceTypeEnum.GroupMembership
             LineRec.CreatedBy = EnsembleViewModel.CurrentUser.UserID
 
             InvoiceLineItem = LineRec

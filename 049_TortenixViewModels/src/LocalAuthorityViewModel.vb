@@ -176,7 +176,7 @@ Public Class LocalAuthorityViewModel
       Dim ResString = GetAbbrv()
       If ResString = "" Then
         If LKViewModel Is Nothing Then
-          ResString = Core.GetAbbreviation(DisplayName)
+          ResString = CoreFunctions.GetAbbreviation(DisplayName)
         Else
           ResString = LKViewModel.AbbrvDsc
         End If

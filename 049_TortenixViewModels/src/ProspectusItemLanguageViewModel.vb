@@ -830,11 +830,11 @@ Public Class ProspectusItemLanguageViewModel
                 ' Any value other than the three listed options, including 0 from an unresolved
                 ' lookup, formats as empty text unless user code supplies a format.
                 Select Case ProspectusItem_StartDateOption
-                    Case TortenixCoreEnums.StartDateOptionEnum.StartAnytime
+                    Case Tortenix.Xperios.Models.ServiceTypeModel.StartDateOptionEnum.StartASAP
                         userCodeValue = "Start anytime"
-                    Case TortenixCoreEnums.StartDateOptionEnum.StartNextHalfTerm
+                    Case Tortenix.Xperios.Models.ServiceTypeModel.StartDateOptionEnum.StartNextHalfTerm
                         userCodeValue = "Start Next Half Term"
-                    Case TortenixCoreEnums.StartDateOptionEnum.StartNextTerm
+                    Case Tortenix.Xperios.Models.ServiceTypeModel.StartDateOptionEnum.StartNextTerm
                         userCodeValue = "Start Next Term"
                     Case Else
                         userCodeValue = ""

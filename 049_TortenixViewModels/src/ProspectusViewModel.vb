@@ -215,7 +215,7 @@ Public Class ProspectusViewModel
          Dim retVal As String = GetAbbrv()
          If retVal = "" Then
             If LKViewModel Is Nothing Then
-               retVal = Core.GetAbbreviation(DisplayName)
+               retVal = CoreFunctions.GetAbbreviation(DisplayName)
             Else
                retVal = LKViewModel.AbbrvDsc
             End If

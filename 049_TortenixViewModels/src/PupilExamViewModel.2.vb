@@ -843,11 +843,8 @@ Partial Public Class PupilExamViewModel
                 If m_PupilID_PupilLK Is Nothing OrElse m_PupilID_PupilLK.ID <> PupilID Then
                     ' The read is started but not awaited, so this call returns the current cache.
                     ' That is Nothing on first access, or the previous pupil right after PupilID
-                    ' changes. The result lands in the field later, and this getter raises no
-                    ' change notification.
-                    Task.Run(Async Function()
-                                 m_PupilID_PupilLK = Await LKPupilViewModel.Read(PupilID)
-                             End Function)
+                    ' changes. The result lands in the field later with its change notification.
+                    Task.Run(Function() EnsurePupilID_PupilLKLoaded())
                 End If
             End If
             Return m_PupilID_PupilLK

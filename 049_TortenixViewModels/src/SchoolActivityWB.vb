@@ -271,7 +271,7 @@ Public Class SchoolActivityWB
                         ' One entry per teacher per session. It shares SessionNo and start time
                         ' with the venue entry but is owned by the teacher and categorised as
                         ' Teacher.
-                        Dim TeacherDiary As DiaryModel = New DiaryModel With {.DiaryID = Guid.NewGuid, .Owner = Teacher.Key, .Subject = ActivityPlanViewModel.ActivityPlanDsc, .Location = VenueName, .SubLocation = RoomDsc, .Description = ActivityPlanViewModel.ActivityPlanDsc & " at " & ActivityPlanViewModel.VenueID_ContactName, .ActivityPlanYear = ActivityPlanYearViewModel.ActivityPlanYear, .SessionNo = i, .ParentSessionNo = 0, .ContactCategory = ServiceTypeCategory.Teacher, .Duration = Duration, .StartDateTime = DiaryDate, .TaskResult = Nothing, .AllDayEvent = False, .Reminder = False, .ReminderMinutesBeforeStart = 0, .PayClaimProcessed = Nothing, .RegisterKey = Nothing}
+                        Dim TeacherDiary As DiaryModel = New DiaryModel With {.DiaryID = Guid.NewGuid, .Owner = Teacher.Key, .Subject = ActivityPlanViewModel.ActivityPlanDsc, .Location = VenueName, .SubLocation = RoomDsc, .Description = ActivityPlanViewModel.ActivityPlanDsc & " at " & ActivityPlanViewModel.VenueID_ContactName, .ActivityPlanYear = ActivityPlanYearViewModel.ActivityPlanYear, .SessionNo = i, .ParentSessionNo = 0, .ContactCategory = TortenixEnums.ContactCategoryEnum.Teacher, .Duration = Duration, .StartDateTime = DiaryDate, .TaskResult = Nothing, .AllDayEvent = False, .Reminder = False, .ReminderMinutesBeforeStart = 0, .PayClaimProcessed = Nothing, .RegisterKey = Nothing}
                         If VenueRoom <> Guid.Empty Then
                             TeacherDiary.VenueRoom = VenueRoom
                         End If
@@ -584,11 +584,11 @@ SkipCentre:
             ' contact category and service type used for the plan and the tuition records.
             If Me.CentreID <> Guid.Empty Then
                 Me.VenueID = Me.CentreID
-                ContactCategory = ContactCategory.Centre
+                ContactCategory = TortenixEnums.ContactCategoryEnum.Centre
                 Me.ServiceType = Parent.CentreDirectServiceType
             Else
                 Me.VenueID = Me.SchoolID
-                ContactCategory = ContactCategory.School
+                ContactCategory = TortenixEnums.ContactCategoryEnum.School
                 Me.ServiceType = Parent.SchoolDirectServiceType
             End If
             'Activity PlanID

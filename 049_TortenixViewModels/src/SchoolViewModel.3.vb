@@ -260,6 +260,27 @@ Partial Public Class SchoolViewModel
       End If
     End Set
   End Property
+
+  ''' <summary>
+  ''' The school category lookup row for SchoolCategory; the same rules as SchoolType_SchoolTypeLK.
+  ''' </summary>
+  Public Property SchoolCategory_SchoolCategoryLK() As LKSchoolCategoryViewModel
+    Get
+      If SchoolCategoryLK Is Nothing Then Return Nothing
+      If m_SchoolCategory_SchoolCategoryLK Is Nothing OrElse m_SchoolCategory_SchoolCategoryLK.ID <> SchoolCategory Then
+        m_SchoolCategory_SchoolCategoryLK = SchoolCategoryLK.FirstOrDefault(Function(x) x.ID = SchoolCategory)
+      End If
+      Return m_SchoolCategory_SchoolCategoryLK
+    End Get
+    Set(value As LKSchoolCategoryViewModel)
+      m_SchoolCategory_SchoolCategoryLK = value
+      If m_SchoolCategory_SchoolCategoryLK IsNot Nothing AndAlso
+        (SchoolCategory Is Nothing OrElse SchoolCategory <> m_SchoolCategory_SchoolCategoryLK.ID) Then
+        SchoolCategory = m_SchoolCategory_SchoolCategoryLK.ID
+        Modified = True
+      End If
+    End Set
+  End Property
   Public ReadOnly Property SchoolType_DisplayName() As String
     Get
       If Bootstrapper.isDesignMode Then Return "(DisplayName)"

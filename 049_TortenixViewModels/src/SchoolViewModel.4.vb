@@ -38,7 +38,37 @@ Partial Public Class SchoolViewModel
         VenueRoom
     End Enum
 #Region "Properties"
+    ''' <summary>
+    ''' The activity plans held at this school, shown on the schedule and diary tabs; made on
+    ''' first use.
+    ''' </summary>
+    Public ReadOnly Property ActivityPlanViewModelCollection As ActivityPlanViewModelCollection
+        Get
+            If m_ActivityPlanViewModelCollection Is Nothing Then
+                m_ActivityPlanViewModelCollection = New ActivityPlanViewModelCollection(Me, ParentContainerViewModel, Me, True)
+            End If
+            Return m_ActivityPlanViewModelCollection
+        End Get
+    End Property
 
+    ''' <summary>
+    ''' Loads the list named by ListLookup once, as CentreViewModel.LoadListLookups does; the
+    ''' schedule tab asks only for the academic years.
+    ''' </summary>
+    Public Async Function LoadListLookups(ListLookup As vmSchoolListLookupEnum) As Task
+        Select Case ListLookup
+            Case vmSchoolListLookupEnum.AcademicYear
+                If Me.AcademicYearLK Is Nothing Then
+                    Dim reply = Await New AcademicYearProxy().AcademicYearLookupAsync("", False)
+                    If Not reply.Success Then
+                        DisplayErrorMessage("Error Loading AcademicYear Lookup", reply.ErrorContext.ToString)
+                    Else
+                        Me.AcademicYearLK = reply.ModelList.Select(Function(m) New LKAcademicYearViewModel With {.LKAcademicYearModel = m}).ToList
+                        RaisePropertyChanged("AcademicYearLK")
+                    End If
+                End If
+        End Select
+    End Function
 #End Region 'Properties
 #Region "Methods"
     Public Overrides Async Function AfterUpdateUserCode() As Task(Of ServerReplyContext)

@@ -83,7 +83,7 @@ Public Class StudyMemberEditViewModel
   Public ReadOnly Property StudyItemUnallocatedList As IEnumerable(Of StudyItemViewModel)
     Get
       Dim UnallocatedItemList = From x In StudyMemberViewModelCollection.StudyItemViewModelCollection.vmList
-                                Where Not StudyMemberItemViewModelCollection.vmFilteredList.Where(Function(S) S.StudyItem Is x.StudyItem).Any
+                                Where Not StudyMemberItemViewModelCollection.vmFilteredList.Where(Function(S) S.StudyItem = x.StudyItem).Any
                                 Order By x.StudyItemType
 
 
@@ -216,7 +216,7 @@ Public Class StudyMemberEditViewModel
             ' Search vmList rather than the filtered list, so an entry marked Removed earlier is
             ' found and restored, not duplicated. Matching is by reference (Is) on StudyItem,
             ' which keeps one entry per study item.
-            Dim EMemberItemViewModel As StudyMemberItemViewModel = (From x In Me.StudyMemberItemViewModelCollection.vmList Where x.StudyItem Is StudyItemViewModel.StudyItem).FirstOrDefault
+            Dim EMemberItemViewModel As StudyMemberItemViewModel = (From x In Me.StudyMemberItemViewModelCollection.vmList Where x.StudyItem = StudyItemViewModel.StudyItem).FirstOrDefault
 
             ' A new entry copies the item's Cost into both Cost and GoodsValue, with bursaries,
             ' discount and VAT at zero. An existing entry is marked Updated rather than added

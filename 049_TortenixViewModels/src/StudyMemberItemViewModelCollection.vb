@@ -219,7 +219,7 @@ Public Class StudyMemberItemViewModelCollection
 
 
             Dim proxy As New StudyItemProxy
-            Dim obj As ServerLKModelListReplyContext(Of LKStudyItemModel) = Await proxy.StudyItemLookupAsync("")
+            Dim obj = Await proxy.StudyItemLookupAsync("")
             Dim List As New List(Of LKStudyItemViewModel)
             If obj.Success Then
                 For Each Item As LKStudyItemModel In obj.ModelList

@@ -396,6 +396,22 @@ Partial Public Class StudyMemberViewModel
       End If
     End Set
   End Property 'Property InvoiceTransID_DLInvoiceLK
+
+  ''' <summary>
+  ''' Loads the invoice lookup row for InvoiceTransID into the cache and tells the bindings.
+  ''' </summary>
+  Private Async Function GetInvoiceTransID_DLInvoiceLKAsync() As Task
+    Dim ID As Guid? = InvoiceTransID
+    If ID Is Nothing Then Exit Function
+    Dim reply As ServerLKModelReplyContext(Of LKDLInvoiceModel) = Await New DLInvoiceProxy().DLInvoiceLookupItemAsync(ID.Value, False)
+    If reply.Success Then
+      m_InvoiceTransID_DLInvoiceLK = New LKDLInvoiceViewModel With {.LKDLInvoiceModel = reply.Model}
+      RaisePropertyChanged("InvoiceTransID_DLInvoiceLK")
+      RaisePropertyChanged("InvoiceTransID_DisplayName")
+    Else
+      DisplayErrorMessage("Lookup DLInvoice", reply.ErrorContext, Nothing)
+    End If
+  End Function
   Public ReadOnly Property InvoiceTransID_DisplayName() As String
     Get
       If IsDesignMode Then

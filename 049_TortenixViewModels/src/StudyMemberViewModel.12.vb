@@ -645,11 +645,9 @@ Partial Public Class StudyMemberViewModel
                     ' The fetch runs on a background task that this getter does not await; the
                     ' value returned below is whatever was cached when the call was made,
                     ' which is Nothing on the first read.
-                    Task.Run(Async Function()
-                                 ' The cache is assigned from the task once the proxy call
-                                 ' completes, so a later read returns the fetched record.
-                                 m_PreviousStudyMember_StudyMemberLK = Await LKStudyMemberRecordCardProxy.RecordCardAsync(PreviousStudyMember)
-                             End Function)
+                    ' The cache is assigned from the task once the proxy call completes, so a
+                    ' later read returns the fetched record.
+                    Task.Run(Function() EnsurePreviousStudyMember_StudyMemberLKLoaded())
                 End If
 
             End If

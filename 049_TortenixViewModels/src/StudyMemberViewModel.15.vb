@@ -197,8 +197,8 @@ Partial Public Class StudyMemberViewModel
                     StudyItems_IsExpanded = True
                 End If
             End Sub)
-        RaisePropertyChanged(NameOf(SummaryVisible))
-        RaisePropertyChanged(NameOf(StudyTransferVisible))
+        RaisePropertyChanged("SummaryVisible")
+        RaisePropertyChanged("StudyTransferVisible")
     End Sub
 
     Public Overrides Function DefineMenuToolBar() As List(Of ToolBarItem)
@@ -392,7 +392,7 @@ Partial Public Class StudyMemberViewModel
         Return show
     End Function
 
-    Public Overrides Sub IsSelectedChanged()
+    Public Sub IsSelectedChanged()
         ' A change of selection refreshes the parent record card's toolbar, not this view
         ' model's own toolbar.
         ParentCollection.ParentRecordCardViewModel.RefreshToolBar()
@@ -419,7 +419,7 @@ Partial Public Class StudyMemberViewModel
             ' Only a change to the consent collection affects this screen; it re-evaluates
             ' whether the consent details are visible. Other property names are ignored.
             Case NameOf(ContactConsentViewModelCollection)
-                RaisePropertyChanged(NameOf(PupilConsentDetails_Visible))
+                RaisePropertyChanged("PupilConsentDetails_Visible")
         End Select
     End Sub
 

@@ -171,7 +171,7 @@ Partial Public Class StudyMemberViewModel
 
     Public Async Function LoadListLookups(ByVal ListLookup As vmStudyMemberListLookupEnum) As Task
         Select Case ListLookup
-            Case vmStudyMemberListLookupEnum.Tag
+            Case vmStudyMemberListLookupEnum.ContactTag
                 ' Tags load only while ContactTagLK is Nothing. A failed load leaves it Nothing,
                 ' so the next call tries again, unlike LoadLookups.
                 If Me.ContactTagLK Is Nothing Then

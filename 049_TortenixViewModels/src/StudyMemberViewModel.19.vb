@@ -52,7 +52,7 @@ Partial Public Class StudyMemberViewModel
                                                                         ParentCollection.ParentContainerViewModel,
                                                                         Me,
                                                                         True)
-            Dim vmServerReply = Await WebLinkViewModelCollection.GetItemsByWebLinkTypeWebLinkKey(Core.Constants.WebLinkTypeEnum.Student, Debtor)
+            Dim vmServerReply = Await WebLinkViewModelCollection.GetItemsByWebLinkTypeWebLinkKey(CommunicationInfo.CommunicationLinkTypeEnum.Student, Debtor)
             If Not vmServerReply.Success Then
                 DisplayErrorMessage("Load Web Links", vmServerReply.ErrorContext)
             Else

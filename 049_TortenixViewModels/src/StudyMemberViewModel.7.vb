@@ -405,9 +405,7 @@ Partial Public Class StudyMemberViewModel
                 ' OrElse matters here. When the cache is Nothing, the ID comparison is never
                 ' evaluated, so no null dereference happens on the first read.
                 If Me.m_Debtor_DebtorLK Is Nothing OrElse Me.m_Debtor_DebtorLK.ID <> Me.Debtor Then
-                    Task.Run(Async Function()
-                                 Dim NewLK As LKDebtorViewModel = LKDebtorCollection.GetLookupWithoutParent(Me.Debtor)
-                             End Function)
+                    Task.Run(Function() EnsureDebtor_DebtorLKLoaded())
                 End If
             End If
             ' Every Debtor_* proxy below reads through this property with ?., so while the cache

@@ -38,4 +38,17 @@ Partial Public Class StudyMemberViewModel
         End If
     End Function
 
+    Public Async Function EnsureDebtor_DebtorLKLoaded() As Task
+        If m_Debtor_DebtorLK Is Nothing OrElse m_Debtor_DebtorLK.ID <> Debtor Then
+            Dim reply As ServerLKModelReplyContext(Of LKDebtorModel) = Await New DebtorProxy().DebtorLookupItemAsync(Debtor, False)
+            If reply.Success = False Then
+                DisplayErrorMessage("Lookup Debtor", reply.ErrorContext, Nothing)
+            Else
+                m_Debtor_DebtorLK = New LKDebtorViewModel With {.LKDebtorModel = reply.Model}
+                RaisePropertyChanged(NameOf(Debtor_DebtorLK))
+                LookupPopulated(NameOf(Debtor_DebtorLK))
+            End If
+        End If
+    End Function
+
 End Class

@@ -108,7 +108,7 @@ Partial Public Class StudyMemberViewModelCollection
                 ' seven days. The Guid is the token at the end of the registration URL.
                 Dim WebLinkModel As New WebLinkModel With {
                         .WebLink = Guid.NewGuid,
-                        .WebLinkType = WebLinkModel.WebLinkTypeEnum.ParentAccountRegistration,
+                        .WebLinkType = CommunicationInfo.CommunicationLinkTypeEnum.StudyMemberInvite,
                         .WebLinkKey = StudyMemberViewModel.Debtor,
                         .WebLinkInfo = "",
                         .ExpiresDateTime = Date.Now.AddDays(7)

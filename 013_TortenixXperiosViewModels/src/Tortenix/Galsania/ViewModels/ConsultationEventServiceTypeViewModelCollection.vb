@@ -11,7 +11,7 @@ Partial Public Class ConsultationEventServiceTypeViewModelCollection
 
     ''' <summary>
     ''' Fills the list with lookup entries for one centre. With ClearList False, the current entries
-    ''' are kept, and a returned entry is skipped when its ReferenceID matches an IDKey already in
+    ''' are kept, and a returned entry is skipped when its ID matches an ID already in
     ''' the list, so lookups can be merged.
     ''' </summary>
     Public Async Function GetLookupByCentreIDAsync(ByVal CentreID As Guid, Optional ByVal ClearList As Boolean = True) As Task(Of ServerReplyContext)
@@ -36,7 +36,7 @@ Partial Public Class ConsultationEventServiceTypeViewModelCollection
                 If ClearList = False Then
                     ' This scans the whole list for each returned entry, so merging m entries into
                     ' n costs about n times m comparisons.
-                    If Me.VmList.Any(Function(e) e.IDKey = LKM.ReferenceID) Then
+                    If Me.VmList.Any(Function(e) e.ID = LKM.ID) Then
                         Continue For
                     End If
                 End If
@@ -68,7 +68,7 @@ Partial Public Class ConsultationEventServiceTypeViewModelCollection
 
             For Each LKM As LKConsultationEventServiceTypeModel In LRC.ModelList
                 If ClearList = False Then
-                    If Me.VmList.Any(Function(e) e.IDKey = LKM.ReferenceID) Then
+                    If Me.VmList.Any(Function(e) e.ID = LKM.ID) Then
                         Continue For
                     End If
                 End If
@@ -98,7 +98,7 @@ Partial Public Class ConsultationEventServiceTypeViewModelCollection
 
             For Each LKM As LKConsultationEventServiceTypeModel In LRC.ModelList
                 If ClearList = False Then
-                    If Me.VmList.Any(Function(e) e.IDKey = LKM.ReferenceID) Then
+                    If Me.VmList.Any(Function(e) e.ID = LKM.ID) Then
                         Continue For
                     End If
                 End If
@@ -128,7 +128,7 @@ Partial Public Class ConsultationEventServiceTypeViewModelCollection
 
             For Each LKM As LKConsultationEventServiceTypeModel In LRC.ModelList
                 If ClearList = False Then
-                    If Me.VmList.Any(Function(e) e.IDKey = LKM.ReferenceID) Then
+                    If Me.VmList.Any(Function(e) e.ID = LKM.ID) Then
                         Continue For
                     End If
                 End If

@@ -218,6 +218,25 @@ Namespace Global.Tortenix.Xperios.ViewModels
             End If
             MyBase.TabIndexChanged(NewTabIndex)
         End Sub
+
+        ' The journals are keyed on Booker, falling back to Debtor and then PupilID, as for the
+        ' other pupil activities.
+        Friend Async Function LoadJournalAsync() As Task
+            Await Me.ProcessLoadJournalAsync(If(Me.Booker, If(Me.Debtor, Me.PupilID)).Value)
+        End Function
+
+        Private Async Function LoadContactJournalAsync() As Task
+            Await Me.ProcessLoadJournalAsync(If(Me.Booker, If(Me.Debtor, Me.PupilID)).Value)
+        End Function
+
+        ' The tuition tab shows the applicant with its hire.
+        Private Async Function LoadTuitionAsync() As Task
+            Await Me.EnsureItemAndHireLoadedAsync()
+        End Function
+
+        Private Async Function LoadEvidenceAsync() As Task
+            Await Me.EnsureRemissionEvidenceLoadedAsync()
+        End Function
         ''' <summary>
         ''' True means FormattedValue holds a replacement label. False leaves the default label in
         ''' place.
@@ -296,19 +315,19 @@ Namespace Global.Tortenix.Xperios.ViewModels
                 ' Subject is mandatory only when editing an activity's detail. It is visible in
                 ' every other case.
                 Case NameOf(Subject)
-                    Return If(Me.DisplayMode = IPupilActivityViewModel.DisplayModeEnum.Activity AndAlso ParentCollection.PupilActivityViewMode = IPupilActivityViewModelCollection.PupilActivityViewModeEnum.EditDetail,
+                    Return If(Me.DisplayMode = IPupilActivityViewModel.DisplayModeEnum.AddActivity AndAlso ParentCollection.PupilActivityViewMode = IPupilActivityViewModelCollection.PupilActivityViewModeEnum.EditDetail,
                     TortenixCoreEnums.CheckVisibilityEnum.Mandatory, TortenixCoreEnums.CheckVisibilityEnum.Visible)
 
                 ' In Activity display with EditDetail mode, teacher and start date are mandatory
                 ' for W, D and V statuses and hidden for any other status. In every other mode
                 ' they are plain visible.
                 Case NameOf(TeacherID)
-                    Return If(Me.DisplayMode = IPupilActivityViewModel.DisplayModeEnum.Activity AndAlso ParentCollection.PupilActivityViewMode = IPupilActivityViewModelCollection.PupilActivityViewModeEnum.EditDetail,
+                    Return If(Me.DisplayMode = IPupilActivityViewModel.DisplayModeEnum.AddActivity AndAlso ParentCollection.PupilActivityViewMode = IPupilActivityViewModelCollection.PupilActivityViewModeEnum.EditDetail,
              If(Me.Status = "W" OrElse Me.Status = "D" OrElse Me.Status = "V", TortenixCoreEnums.CheckVisibilityEnum.Mandatory, TortenixCoreEnums.CheckVisibilityEnum.NotVisible),
              TortenixCoreEnums.CheckVisibilityEnum.Visible)
 
                 Case NameOf(StartDate)
-                    Return If(Me.DisplayMode = IPupilActivityViewModel.DisplayModeEnum.Activity AndAlso ParentCollection.PupilActivityViewMode = IPupilActivityViewModelCollection.PupilActivityViewModeEnum.EditDetail,
+                    Return If(Me.DisplayMode = IPupilActivityViewModel.DisplayModeEnum.AddActivity AndAlso ParentCollection.PupilActivityViewMode = IPupilActivityViewModelCollection.PupilActivityViewModeEnum.EditDetail,
                 If(Me.Status = "W" OrElse Me.Status = "D" OrElse Me.Status = "V", TortenixCoreEnums.CheckVisibilityEnum.Mandatory, TortenixCoreEnums.CheckVisibilityEnum.NotVisible),
                 TortenixCoreEnums.CheckVisibilityEnum.Visible)
 
