@@ -1772,7 +1772,7 @@ Public Class AcademicYearViewModel
                         Else
                             'Reset Fields
                             If LKAcademicYearViewModelCollection Is Nothing = False AndAlso LKAcademicYearViewModelCollection.VMLK Is Nothing = False Then
-                                Dim LKViewModelList As IEnumerable(Of LKAcademicYearViewModel) = LKAcademicYearViewModelCollection.VMLK.Where(Function(x) x.AcademicYear = Me.AcademicYear)
+                                Dim LKViewModelList As IEnumerable(Of LKAcademicYearViewModel) = LKAcademicYearViewModelCollection.VMLK.Where(Function(x) x.ID = Me.AcademicYear)
                                 Dim LKViewModel As LKAcademicYearViewModel = LKViewModelList.FirstOrDefault()
                                 If LKViewModel Is Nothing = False Then
                                     LKViewModel.LKAcademicYearModel = LKModel
@@ -1792,7 +1792,7 @@ Public Class AcademicYearViewModel
                 Dim LKViewModel As LKAcademicYearViewModel = Nothing
                 If LKAcademicYearViewModelCollection IsNot Nothing Then
                     LKViewModel = (From Rec In LKAcademicYearViewModelCollection.VMLK
-                                     Where Rec.AcademicYear = Me.AcademicYear).FirstOrDefault()
+                                     Where Rec.ID = Me.AcademicYear).FirstOrDefault()
                     Dim LKModel As LKAcademicYearModel = If(LKViewModel Is Nothing, Nothing, LKViewModel.LKAcademicYearModel)
                     LKAcademicYearViewModelCollection.VMLK.Remove(LKViewModel)
 
@@ -2080,7 +2080,7 @@ Public Class AcademicYearViewModel
                 ' 2025 when 2024 is the highest. If the list is empty, CurrentAcademicYearNo is
                 ' used. The setters only write when ItemModel is set, so these lines come after
                 ' the base AddRecord.
-                Me.AcademicYearNo = If(DisplayContainerViewModel.LKViewModelCollection.GetFilteredLKList.Count() <= 0, XperiosViewModel.CurrentAcademicYearNo, DisplayContainerViewModel.LKViewModelCollection.GetFilteredLKList.Max(Function(x As LKAcademicYearViewModel) x.AcademicYearNo) + 1)
+                Me.AcademicYearNo = If(DisplayContainerViewModel.LKViewModelCollection.GetFilteredLKList.Count() <= 0, XperiosViewModel.CurrentAcademicYearNo, DisplayContainerViewModel.LKViewModelCollection.GetFilteredLKList.Cast(Of LKAcademicYearViewModel).Max(Function(x) x.AcademicYearNo) + 1)
                 ' Setting AcademicYearNo has already moved DefaultFirstSession in
                 ' PropertyModified. This line then pins it to the 3rd of the configured start
                 ' month, for example 3 Sep 2025 when the start month is 9.

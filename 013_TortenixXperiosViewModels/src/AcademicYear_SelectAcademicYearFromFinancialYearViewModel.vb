@@ -73,7 +73,7 @@ Public Class AcademicYear_SelectAcademicYearFromFinancialYearViewModel
             Dim Label As String = ""
             ' A user-defined label takes precedence; otherwise the language string is used,
             ' falling back to "Academic Year".
-            If Not UserGetLabelDsc("AcademicYear", Label) Then Label = XperiosLanguage.GetLanguageString(stringName:="AcademicYear", DefaultText:="Academic Year")
+            If Not UserGetLabelDsc("AcademicYear", Label) Then Label = XperiosLanguage.GetLanguageString(Key:="AcademicYear", Fallback:="Academic Year")
             Return Label
         End Get
     End Property

@@ -393,7 +393,7 @@ Public Class ActivityCancelReasonViewModel
                             Await LKActivityCancelReasonViewModelCollection.SetCurrentLKViewModelAsync(NewVM)
                         End If
                     ElseIf LKActivityCancelReasonViewModelCollection IsNot Nothing AndAlso LKActivityCancelReasonViewModelCollection.VMLK IsNot Nothing Then
-                        Dim LKVM = LKActivityCancelReasonViewModelCollection.VMLK.Where(Function(m) m.ActivityCancelReason = Me.ActivityCancelReason).FirstOrDefault
+                        Dim LKVM = LKActivityCancelReasonViewModelCollection.VMLK.Where(Function(m) m.ID = Me.ActivityCancelReason).FirstOrDefault
                         If LKVM IsNot Nothing Then LKVM.LKActivityCancelReasonModel = LKM
                     End If
                 End If
@@ -401,7 +401,7 @@ Public Class ActivityCancelReasonViewModel
         ElseIf ItemModel.WasDeleted Then
             Dim VMModel As LKActivityCancelReasonViewModel = Nothing
             If LKActivityCancelReasonViewModelCollection IsNot Nothing Then
-                VMModel = LKActivityCancelReasonViewModelCollection.VMLK.Where(Function(m) m.ActivityCancelReason = Me.ActivityCancelReason).FirstOrDefault
+                VMModel = LKActivityCancelReasonViewModelCollection.VMLK.Where(Function(m) m.ID = Me.ActivityCancelReason).FirstOrDefault
 
                 Dim LKM = VMModel.LKActivityCancelReasonModel
 

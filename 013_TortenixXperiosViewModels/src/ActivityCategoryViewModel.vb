@@ -363,7 +363,7 @@ Public Class ActivityCategoryViewModel
                     Else
                         If LKActivityCategoryViewModelCollection Is Nothing OrElse LKActivityCategoryViewModelCollection.VMLK Is Nothing Then Exit Function
                         'Update the Lookup
-                        Dim LKViewModel As LKActivityCategoryViewModel = LKActivityCategoryViewModelCollection.VMLK.Where(Function(fs) fs.ActivityCategory = Me.ActivityCategory).FirstOrDefault
+                        Dim LKViewModel As LKActivityCategoryViewModel = LKActivityCategoryViewModelCollection.VMLK.Where(Function(fs) fs.ID = Me.ActivityCategory).FirstOrDefault
                         If LKViewModel Is Nothing Then Exit Function
                         LKViewModel.LKActivityCategoryModel = LKModel
                     End If
@@ -374,7 +374,7 @@ Public Class ActivityCategoryViewModel
             'Delete Lookup Record and Refresh List
             Dim LKViewModel As LKActivityCategoryViewModel = Nothing
             If LKActivityCategoryViewModelCollection IsNot Nothing Then
-                LKViewModel = LKActivityCategoryViewModelCollection.VMLK.Where(Function(fs) fs.ActivityCategory = Me.ActivityCategory).FirstOrDefault
+                LKViewModel = LKActivityCategoryViewModelCollection.VMLK.Where(Function(fs) fs.ID = Me.ActivityCategory).FirstOrDefault
                 Dim DeletedLKModel As LKActivityCategoryModel = LKViewModel.LKActivityCategoryModel
                 LKActivityCategoryViewModelCollection.VMLK.Remove(LKViewModel)
                 ' After removal the current lookup is cleared if the filtered list is empty;

@@ -23,7 +23,7 @@ Partial Public Class PupilActivityViewModelCollection
             With Await HireViewModel.EnsureItemLoadedAsync
                 If Not .Success Then
                     DisplayErrorMessage("LoadAsync Hire", .ErrorContext)
-                    Return .Self
+                    Return .ToServerReplyContext
                 Else
                     Await rac.EnsureItemLoadedAsync
 
@@ -46,11 +46,13 @@ Partial Public Class PupilActivityViewModelCollection
 
                     Dim vdp As New DisplayPanelViewModel With {.View = view, .ViewModel = vm}
 
-                    vm.CloseAction = AddressOf CloseFlyinPanel
-                    ' On save, the hire's duration is recalculated from its start and end dates.
+                    vm.CloseAction = Sub()
+                                         Me.DisplayContainerViewModel.FlyinPanelShow = False
+                                     End Sub
+                    ' Saving closes the panel, as the dialog base leaves closing to SaveAction.
                     vm.SaveAction =
                         Sub()
-                            vm.HireViewModel.CalculateDurationFromStartEnd()
+                            Me.DisplayContainerViewModel.FlyinPanelShow = False
                         End Sub
                     Me.DisplayContainerViewModel.FlyinPanel = vdp
                     Me.DisplayContainerViewModel.FlyinPanelShow = True
@@ -81,12 +83,12 @@ Partial Public Class PupilActivityViewModelCollection
 
             ' The first failure stops the loop; items already re-offered stay re-offered and the
             ' modified flags are not set.
-            With Await CType(vm, EventDelegateViewModel).DefineAndReInviteAsync(vm.ServiceType_ServiceTypeLK)
+            With Await CType(vm, EventDelegateViewModel).DefineAndReInviteAsync(vm.LKServiceTypeViewModel)
                 If Not .Success Then
                     uosu?.AbortScreenUpdate()
 
                     DisplayErrorMessage("Get Pupil Activity", .ErrorContext)
-                    Return .Self
+                    Return .ToServerReplyContext
                 End If
             End With
 
@@ -108,11 +110,11 @@ Partial Public Class PupilActivityViewModelCollection
                     Continue For
                 End If
 
-                With Await CType(vm, EventDelegateViewModel).ReInviteAsync(CType(vm, EventDelegateViewModel).ServiceType_ServiceTypeLK, vm.ActivityDsc)
+                With Await CType(vm, EventDelegateViewModel).ReInviteAsync(vm.LKServiceTypeViewModel, vm.ActivityDsc)
                     If Not .Success Then
                         ur.AbortScreenUpdate()
                         DisplayErrorMessage("Get Pupil Activity", .ErrorContext)
-                        Return .Self
+                        Return .ToServerReplyContext
                     End If
                 End With
             Next
@@ -137,19 +139,19 @@ Partial Public Class PupilActivityViewModelCollection
             With Await DirectCast(CurrentListViewModel, TuitionApplicantViewModel).DefineEditStartDateAsync()
             End With
             CurrentListViewModel.PerformCalculationOnChange = True
-            PupilActivityViewMode = PupilActivityViewModeEnum.ChangeStartTuition
+            PupilActivityViewMode = IPupilActivityViewModelCollection.PupilActivityViewModeEnum.ChangeStartTuition
 
         ElseIf CurrentListViewModel.IsHireType Then
             With Await DirectCast(CurrentListViewModel, HireViewModel).DefineEditStartDateAsync()
             End With
             CurrentListViewModel.PerformCalculationOnChange = True
-            PupilActivityViewMode = PupilActivityViewModeEnum.ChangeStartTuition
+            PupilActivityViewMode = IPupilActivityViewModelCollection.PupilActivityViewModeEnum.ChangeStartTuition
 
         ElseIf CurrentListViewModel.IsGroupMemberType Then
             With Await DirectCast(CurrentListViewModel, GroupMemberViewModel).DefineEditStartDateAsync()
             End With
             CurrentListViewModel.PerformCalculationOnChange = True
-            PupilActivityViewMode = PupilActivityViewModeEnum.ChangeStartTuition
+            PupilActivityViewMode = IPupilActivityViewModelCollection.PupilActivityViewModeEnum.ChangeStartTuition
         End If
 
         Return New ServerReplyContext()
@@ -168,7 +170,7 @@ Partial Public Class PupilActivityViewModelCollection
                 If Not .Success Then
                     DisplayErrorMessage("Edit Start Date", .ErrorContext)
                     la.AbortScreenUpdate()
-                    Return .Self
+                    Return .ToServerReplyContext
                 End If
                 ' Progress advances only after an item succeeds.
                 la.IncrementProgress()
@@ -192,7 +194,7 @@ Partial Public Class PupilActivityViewModelCollection
                         If Not .Success Then
                             uosu.AbortScreenUpdate()
                             DisplayErrorMessage("Get Member", .ErrorContext)
-                            Return .Self
+                            Return .ToServerReplyContext
                         End If
                     End With
 

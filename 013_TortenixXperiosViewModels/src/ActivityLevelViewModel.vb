@@ -304,7 +304,7 @@ Partial Public Class ActivityLevelViewModel
 
                             ' For a change, the matching entry's model is replaced in place. If
                             ' there is no match, nothing is added.
-                            Dim LKViewModel As LKActivityLevelViewModel = LKActivityLevelViewModelCollection.VMLK.Where(Function(c) c.ActivityLevel.Value = Me.ActivityLevel).FirstOrDefault
+                            Dim LKViewModel As LKActivityLevelViewModel = LKActivityLevelViewModelCollection.VMLK.Where(Function(c) c.ID = Me.ActivityLevel).FirstOrDefault
 
                             If LKViewModel IsNot Nothing Then
 
@@ -329,7 +329,7 @@ Partial Public Class ActivityLevelViewModel
 
             If LKActivityLevelViewModelCollection IsNot Nothing Then
 
-                DisplayViewModel = LKActivityLevelViewModelCollection.VMLK.Where(Function(c) c.ActivityLevel.Value = Me.ActivityLevel).FirstOrDefault
+                DisplayViewModel = LKActivityLevelViewModelCollection.VMLK.Where(Function(c) c.ID = Me.ActivityLevel).FirstOrDefault
 
                 Dim LKItem As Models.LKActivityLevelModel = DisplayViewModel?.LKActivityLevelModel
 

@@ -38,7 +38,7 @@ Partial Public Class ActivityPlanYearViewModel
               DiaryTermSummaryVmTarget = New DiaryTermSummaryViewModel With {
                 .ActivityPlanYear = Me,
                 .AcademicYearTerm = DiaryViewModelGroup.AcademicYearTerm,
-                .LKAcademicYearTermViewModel = (From x In Me.ActivityPlanViewModel.AvailableAcademicYearTermLK Where x.AcademicYearTerm = DiaryViewModelGroup.AcademicYearTerm).FirstOrDefault
+                .LKAcademicYearTermViewModel = (From x In Me.ActivityPlanViewModel.AvailableAcademicYearTermLK Where x.ID = DiaryViewModelGroup.AcademicYearTerm).FirstOrDefault
               }
               Me.m_DiaryTermSummaryViewModelList.Add(DiaryTermSummaryVmTarget)
             End If

@@ -134,7 +134,7 @@ Partial Public Class ActivityRateViewModel
                             End If
                         ElseIf LKActivityRateViewModelCollection IsNot Nothing Then
                             If LKActivityRateViewModelCollection.VMLK IsNot Nothing Then
-                                Dim oViewModel As LKActivityRateViewModel = LKActivityRateViewModelCollection.VMLK.Where(Function(u) u.ActivityRate = Me.ActivityRate).FirstOrDefault
+                                Dim oViewModel As LKActivityRateViewModel = LKActivityRateViewModelCollection.VMLK.Where(Function(u) u.ID = Me.ActivityRate).FirstOrDefault
                                 If oViewModel IsNot Nothing Then
                                     oViewModel.LKActivityRateModel = oLKModel
                                 End If
@@ -146,7 +146,7 @@ Partial Public Class ActivityRateViewModel
         ElseIf ItemModel.WasDeleted Then
             Dim oDeletedRecord As LKActivityRateViewModel = Nothing
             If LKActivityRateViewModelCollection IsNot Nothing Then
-                oDeletedRecord = LKActivityRateViewModelCollection.VMLK.Where(Function(u) u.ActivityRate = Me.ActivityRate).FirstOrDefault
+                oDeletedRecord = LKActivityRateViewModelCollection.VMLK.Where(Function(u) u.ID = Me.ActivityRate).FirstOrDefault
                 Dim oLKModel As LKActivityRateModel = oDeletedRecord.LKActivityRateModel
                 LKActivityRateViewModelCollection.VMLK.Remove(oDeletedRecord)
                 ' Once the last visible entry is removed, the current item is cleared. Otherwise

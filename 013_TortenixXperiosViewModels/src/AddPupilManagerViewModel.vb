@@ -276,7 +276,7 @@ Partial Public Class AddPupilManagerViewModel
                     ' AvailableTeachingGroupLK returns Nothing before lookups are loaded, so
                     ' this requires TeachingGroupLK to be set first. Nullable.Equals lets a
                     ' Nothing ID match an item whose TeachingGroup is Nothing.
-                    TeachingGroup_TeachingGroupLK = AvailableTeachingGroupLK.FirstOrDefault(Function(x) Nullable.Equals(x.TeachingGroup, value))
+                    TeachingGroup_TeachingGroupLK = AvailableTeachingGroupLK.FirstOrDefault(Function(x) Nullable.Equals(x.ID, value))
                 End If
             End Set
         End Property
@@ -932,7 +932,7 @@ Partial Public Class AddPupilManagerViewModel
                 ' rather than Nothing.
                 pupil.Subject = AppGuid.Empty
             Else
-                pupil.Subject = iSubject.Subject
+                pupil.Subject = iSubject.ID
             End If
             ' Gender is matched by prefix, so a single letter such as "M" picks the first
             ' gender whose description starts with it, in GenderLK order. This searches the
@@ -942,13 +942,13 @@ Partial Public Class AddPupilManagerViewModel
             If iGender Is Nothing Then
                 pupil.Gender = AppGuid.Empty
             Else
-                pupil.Gender = iGender.Gender
+                pupil.Gender = iGender.ID
             End If
             Dim iTeachingGroup = TeachingGroupLK.Where(Function(x) x.TeachingGroupDsc = pupilWB.TeachingGroup).FirstOrDefault
             If iTeachingGroup Is Nothing Then
                 pupil.TeachingGroup = AppGuid.Empty
             Else
-                pupil.TeachingGroup = iTeachingGroup.TeachingGroup
+                pupil.TeachingGroup = iTeachingGroup.ID
             End If
             ' School years are matched on their display text, not their key. A row whose text
             ' matches no entry gets the default pair, which has key 0 and text Nothing.

@@ -47,7 +47,7 @@ Partial Public Class ApplicationLineViewModel
         Me.BeforeGetItem()
 
         ' The mask is sent to the service so that it returns the dependants the flags select.
-        Dim ServerReply As ServerModelReplyContext(Of ApplicationLineModel) = Await New ApplicationLineProxy(Me.UseMaster, False).GetApplicationLineAsync(ID, Me.IncludeDependantsMask)
+        Dim ServerReply As ServerModelReplyContext(Of ApplicationLineModel) = Await New ApplicationLineProxy(Me.UseMaster, False).GetApplicationLineModelAsync(ID, Me.IncludeDependantsMask)
 
         ' A failed reply is returned as it is, leaving ItemModel and Modified unchanged.
         If ServerReply.Success Then
@@ -143,7 +143,7 @@ Partial Public Class ApplicationLineViewModel
         If ServerReply.Success Then
 
             'Execute Update on remote server
-            ServerReply = Await New ApplicationLineProxy(Me.UseMaster, False).UpdateApplicationLineAsync(Me.ItemModel)
+            ServerReply = Await New ApplicationLineProxy(Me.UseMaster, False).UpdateApplicationLineModelAsync(Me.ItemModel)
 
             'The state is no longer modified 
             If ServerReply.Success Then

@@ -14,7 +14,7 @@ Partial Public Class ApplicationLineViewModelCollection
     Public Async Function GetItemsByExamCentreAsync(ExamCentre As Guid,
                                                    Optional IncludeApplicationLineDependantsMask As Int32 = 0) As Task(Of ServerModelListReplyContext(Of ApplicationLineModel))
         ' A new proxy is built on each call, so a change to UseMaster applies from the next fetch.
-        Dim _result = Await New ApplicationLineProxy(UseMaster:=Me.UseMaster).GetApplicationLineByExamCentreAsync(ExamCentre:=ExamCentre, IncludeApplicationLineDependantsMask)
+        Dim _result = Await New ApplicationLineProxy(UseMaster:=Me.UseMaster).GetApplicationLineModelListByExamCentreAsync(ExamCentre:=ExamCentre, IncludeApplicationLineDependantsMask)
         Await Me.LoadListAsync(_result, True)
         ' A collection that holds another record's dependants skips the lookups, so LookupsLoaded
         ' keeps its earlier value.
@@ -28,7 +28,7 @@ Partial Public Class ApplicationLineViewModelCollection
     End Function
     Public Async Function GetItemsByExamBoardGradeAsync(ExamBoardGrade As Guid,
                                                    Optional IncludeApplicationLineDependantsMask As Int32 = 0) As Task(Of ServerModelListReplyContext(Of ApplicationLineModel))
-        Dim _result = Await New ApplicationLineProxy(UseMaster:=Me.UseMaster).GetApplicationLineByExamBoardGradeAsync(ExamBoardGrade:=ExamBoardGrade, IncludeApplicationLineDependantsMask)
+        Dim _result = Await New ApplicationLineProxy(UseMaster:=Me.UseMaster).GetApplicationLineModelListByExamBoardGradeAsync(ExamBoardGrade:=ExamBoardGrade, IncludeApplicationLineDependantsMask)
         Await Me.LoadListAsync(_result, True)
         If Not (Me.IsDependancyViewModel) Then
 
@@ -38,7 +38,7 @@ Partial Public Class ApplicationLineViewModelCollection
     End Function
     Public Async Function GetItemsByExamSessionTimeSlotAsync(ExamSessionTimeSlot As Guid,
                                                    Optional IncludeApplicationLineDependantsMask As Int32 = 0) As Task(Of ServerModelListReplyContext(Of ApplicationLineModel))
-        Dim _result = Await New ApplicationLineProxy(UseMaster:=Me.UseMaster).GetApplicationLineByExamSessionTimeSlotAsync(ExamSessionTimeSlot:=ExamSessionTimeSlot, IncludeApplicationLineDependantsMask)
+        Dim _result = Await New ApplicationLineProxy(UseMaster:=Me.UseMaster).GetApplicationLineModelListByExamSessionTimeSlotAsync(ExamSessionTimeSlot:=ExamSessionTimeSlot, IncludeApplicationLineDependantsMask)
         Await Me.LoadListAsync(_result, True)
         If Not (Me.IsDependancyViewModel) Then
 
@@ -48,7 +48,7 @@ Partial Public Class ApplicationLineViewModelCollection
     End Function
     Public Async Function GetItemsByGenderAsync(Gender As Guid,
                                                    Optional IncludeApplicationLineDependantsMask As Int32 = 0) As Task(Of ServerModelListReplyContext(Of ApplicationLineModel))
-        Dim _result = Await New ApplicationLineProxy(UseMaster:=Me.UseMaster).GetApplicationLineByGenderAsync(Gender:=Gender, IncludeApplicationLineDependantsMask)
+        Dim _result = Await New ApplicationLineProxy(UseMaster:=Me.UseMaster).GetApplicationLineModelListByGenderAsync(Gender:=Gender, IncludeApplicationLineDependantsMask)
         Await Me.LoadListAsync(_result, True)
         If Not (Me.IsDependancyViewModel) Then
 

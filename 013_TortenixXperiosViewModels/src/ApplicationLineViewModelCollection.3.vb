@@ -14,7 +14,7 @@ Partial Public Class ApplicationLineViewModelCollection
         Dim _context As ServerModelListReplyContext(Of ApplicationLineModel)
         ' A new proxy is made on each call, taking this collection's UseMaster setting. The
         ' dependants mask is passed through unchanged, with 0 by default.
-        _context = Await New ApplicationLineProxy(Me.UseMaster, False).GetApplicationLineByAdditionalInformationFormAsync(AdditionalInformationForm, IncludeApplicationLineDependantsMask)
+        _context = Await New ApplicationLineProxy(Me.UseMaster, False).GetApplicationLineModelListByAdditionalInformationFormAsync(AdditionalInformationForm, IncludeApplicationLineDependantsMask)
         Await LoadListAsync(_context, True)
         ' Lookups load only after the list. A list that belongs to another record skips them, so
         ' LookupsLoaded keeps its earlier value.
@@ -25,7 +25,7 @@ Partial Public Class ApplicationLineViewModelCollection
 
     Public Async Function GetItemsByHireInformationFormAsync(HireInformationForm As Guid, Optional ByVal IncludeApplicationLineDependantsMask As Integer = 0) As Task(Of ServerModelListReplyContext(Of ApplicationLineModel))
         Dim _context As ServerModelListReplyContext(Of ApplicationLineModel)
-        _context = Await New ApplicationLineProxy(Me.UseMaster, False).GetApplicationLineByHireInformationFormAsync(HireInformationForm, IncludeApplicationLineDependantsMask)
+        _context = Await New ApplicationLineProxy(Me.UseMaster, False).GetApplicationLineModelListByHireInformationFormAsync(HireInformationForm, IncludeApplicationLineDependantsMask)
         Await LoadListAsync(_context, True)
         If Not Me.IsDependancyViewModel Then Me.LookupsLoaded = Await Me.LoadLookupsAsync()
         Return _context
@@ -33,7 +33,7 @@ Partial Public Class ApplicationLineViewModelCollection
 
     Public Async Function GetItemsByMedicalInformationFormAsync(MedicalInformationForm As Guid, Optional ByVal IncludeApplicationLineDependantsMask As Integer = 0) As Task(Of ServerModelListReplyContext(Of ApplicationLineModel))
         Dim _context As ServerModelListReplyContext(Of ApplicationLineModel)
-        _context = Await New ApplicationLineProxy(Me.UseMaster, False).GetApplicationLineByMedicalInformationFormAsync(MedicalInformationForm, IncludeApplicationLineDependantsMask)
+        _context = Await New ApplicationLineProxy(Me.UseMaster, False).GetApplicationLineModelListByMedicalInformationFormAsync(MedicalInformationForm, IncludeApplicationLineDependantsMask)
         Await LoadListAsync(_context, True)
         If Not Me.IsDependancyViewModel Then Me.LookupsLoaded = Await Me.LoadLookupsAsync()
         Return _context
@@ -41,7 +41,7 @@ Partial Public Class ApplicationLineViewModelCollection
 
     Public Async Function GetItemsByPupilIDAsync(PupilID As Guid, Optional ByVal IncludeApplicationLineDependantsMask As Integer = 0) As Task(Of ServerModelListReplyContext(Of ApplicationLineModel))
         Dim _context As ServerModelListReplyContext(Of ApplicationLineModel)
-        _context = Await New ApplicationLineProxy(Me.UseMaster, False).GetApplicationLineByPupilIDAsync(PupilID, IncludeApplicationLineDependantsMask)
+        _context = Await New ApplicationLineProxy(Me.UseMaster, False).GetApplicationLineModelListByPupilIDAsync(PupilID, IncludeApplicationLineDependantsMask)
         Await LoadListAsync(_context, True)
         If Not Me.IsDependancyViewModel Then Me.LookupsLoaded = Await Me.LoadLookupsAsync()
         Return _context

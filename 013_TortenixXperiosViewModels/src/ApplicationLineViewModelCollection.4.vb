@@ -16,7 +16,7 @@ Partial Public Class ApplicationLineViewModelCollection
 
         ' A new proxy is created on every call. UseMaster is passed through, and the
         ' dependants mask goes to the proxy unchanged, 0 by default.
-        rc = Await New DataProxy.ApplicationLineProxy(UseMaster, False).GetApplicationLineByResourceGroupAsync(ResourceGroup, IncludeApplicationLineDependantsMask)
+        rc = Await New DataProxy.ApplicationLineProxy(UseMaster, False).GetApplicationLineModelListByResourceGroupAsync(ResourceGroup, IncludeApplicationLineDependantsMask)
         ' The lines are loaded before lookups are requested, so an exception from
         ' LoadLookupsAsync still leaves the lines in the list.
         Await LoadListAsync(rc, True)
@@ -41,7 +41,7 @@ Partial Public Class ApplicationLineViewModelCollection
     Public Async Function GetItemsByServiceTypeAsync(ServiceType As Guid, Optional IncludeApplicationLineDependantsMask As Integer = 0) As Task(Of ServerModelListReplyContext(Of Models.ApplicationLineModel))
         Dim rc As ServerModelListReplyContext(Of Models.ApplicationLineModel)
 
-        rc = Await New DataProxy.ApplicationLineProxy(UseMaster, False).GetApplicationLineByServiceTypeAsync(ServiceType, IncludeApplicationLineDependantsMask)
+        rc = Await New DataProxy.ApplicationLineProxy(UseMaster, False).GetApplicationLineModelListByServiceTypeAsync(ServiceType, IncludeApplicationLineDependantsMask)
         Await LoadListAsync(rc, True)
         ' As with resource groups, a list owned by another record skips lookup loading.
         If Not IsDependancyViewModel Then
@@ -61,7 +61,7 @@ Partial Public Class ApplicationLineViewModelCollection
     Public Async Function GetItemsBySubjectAsync(Subject As Guid, Optional IncludeApplicationLineDependantsMask As Integer = 0) As Task(Of ServerModelListReplyContext(Of Models.ApplicationLineModel))
         Dim rc As ServerModelListReplyContext(Of Models.ApplicationLineModel)
 
-        rc = Await New DataProxy.ApplicationLineProxy(UseMaster, False).GetApplicationLineBySubjectAsync(Subject, IncludeApplicationLineDependantsMask)
+        rc = Await New DataProxy.ApplicationLineProxy(UseMaster, False).GetApplicationLineModelListBySubjectAsync(Subject, IncludeApplicationLineDependantsMask)
         Await LoadListAsync(rc, True)
         ' As with resource groups, a list owned by another record skips lookup loading.
         If Not IsDependancyViewModel Then
@@ -81,7 +81,7 @@ Partial Public Class ApplicationLineViewModelCollection
     Public Async Function GetItemsByTransferedFromAsync(TransferedFrom As Guid, Optional IncludeApplicationLineDependantsMask As Integer = 0) As Task(Of ServerModelListReplyContext(Of Models.ApplicationLineModel))
         Dim rc As ServerModelListReplyContext(Of Models.ApplicationLineModel)
 
-        rc = Await New DataProxy.ApplicationLineProxy(UseMaster, False).GetApplicationLineByTransferedFromAsync(TransferedFrom, IncludeApplicationLineDependantsMask)
+        rc = Await New DataProxy.ApplicationLineProxy(UseMaster, False).GetApplicationLineModelListByTransferedFromAsync(TransferedFrom, IncludeApplicationLineDependantsMask)
         Await LoadListAsync(rc, True)
         ' As with resource groups, a list owned by another record skips lookup loading.
         If Not IsDependancyViewModel Then

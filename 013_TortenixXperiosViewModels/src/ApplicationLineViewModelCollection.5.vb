@@ -12,7 +12,7 @@ Partial Public Class ApplicationLineViewModelCollection
 
         Dim proxy = New ApplicationLineProxy(MyBase.UseMaster, False)
         Dim iServerReply = Await proxy _
-                                 .GetApplicationLineByVATCodeAsync(VATCode, IncludeApplicationLineDependantsMask)
+                                 .GetApplicationLineModelListByVATCodeAsync(VATCode, IncludeApplicationLineDependantsMask)
 
         Await Me.LoadListAsync(iServerReply, True)
         ' Lookups are loaded only when this collection is not a dependency view model.
@@ -54,7 +54,7 @@ Partial Public Class ApplicationLineViewModelCollection
         For Each iItem In ItemList
             ' Lines are matched by ApplicationLineId so an existing view model gets the new
             ' model instead of a second copy.
-            Dim iVM = Me.VmList.Where(Function(x) x.ItemModel.ApplicationLineId = iItem.ApplicationLineId).FirstOrDefault
+            Dim iVM = Me.VmList.Where(Function(x) x.ItemModel.ApplicationLine = iItem.ApplicationLine).FirstOrDefault
             If iVM Is Nothing Then
                 iVM = New ApplicationLineViewModel(Me, True, iItem, Nothing, True)
             Else
@@ -74,11 +74,11 @@ Partial Public Class ApplicationLineViewModelCollection
         Dim iReply As New ServerReplyContext
         Dim iProxy As New ApplicationLineProxy(Me.UseMaster, False)
         Dim iList = Me.VmList.Where(Function(x) x.ItemModelBase IsNot Nothing AndAlso
-                                                          x.ItemModelBase.WasAddedOrModifiedOrDeleted(ObjectStateAction)).Select(Function(x) x.ItemModel).ToList
+                                                          x.ItemModelBase.IsUpdateRequired(ObjectStateAction)).Select(Function(x) x.ItemModel).ToList
         ' With nothing to send there is no server call and no progress step, but wrap-up and
         ' accept still run.
         If iList.Count > 0 Then
-            iReply = Await iProxy.UpdateApplicationLineListAsync(iList)
+            iReply = Await iProxy.UpdateApplicationLineModelListAsync(iList)
 
             For Each iItemVM In Me.VmList.Where(Function(x) x.ItemModelBase IsNot Nothing AndAlso
                                                               x.ItemModelBase.WasAddedOrModifiedOrDeleted())
@@ -106,7 +106,7 @@ Partial Public Class ApplicationLineViewModelCollection
         Next
 
         'Accept changes
-        For Each iItemVM In Me.VmList.Where(Function(x) x.WasAddedOrModifiedOrDeleted(ObjectStateAction)).ToList
+        For Each iItemVM In Me.VmList.Where(Function(x) x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.WasAddedOrModifiedOrDeleted()).ToList
             iItemVM.ItemModel.AcceptAllChanges()
             If iItemVM.ItemModel.ObjectState = ObjectStateEnum.Deleted Then Me.VmList.Remove(iItemVM)
         Next

@@ -13,7 +13,7 @@ Partial Public Class ApplicationLineViewModelCollection
 
     Public Async Function GetItemAsync(ID As Guid, ApplicationLineDependantsFlag As ApplicationLineDependantEnum) As Task(Of ServerReplyContext)
 
-        Dim SRC As ServerModelReplyContext(Of ApplicationLineModel) = Await New ApplicationLineProxy(UseMaster, False).GetApplicationLineAsync(ID, ApplicationLineDependantsFlag)
+        Dim SRC As ServerModelReplyContext(Of ApplicationLineModel) = Await New ApplicationLineProxy(UseMaster, False).GetApplicationLineModelAsync(ID, ApplicationLineDependantsFlag)
 
         If SRC.Success AndAlso SRC.Model IsNot Nothing Then
 
@@ -25,8 +25,8 @@ Partial Public Class ApplicationLineViewModelCollection
             Await NewVm.InitialiseDataloadAsync()
 
             ' VB And is bitwise here, and any nonzero result counts as True, so consents load only
-            ' when the ApplicationLineContactConsents bit is set in the flag.
-            If ApplicationLineDependantsFlag And ApplicationLineDependantEnum.ApplicationLineContactConsents Then
+            ' when the ApplicationLineContactConsentModel bit is set in the flag.
+            If ApplicationLineDependantsFlag And ApplicationLineDependantEnum.ApplicationLineContactConsentModel Then
                 Await NewVm.ApplicationLineContactConsentViewModelCollection.LoadDependantListAsync(SRC.Model.ApplicationLineContactConsentModels)
             End If
 
@@ -53,7 +53,7 @@ Partial Public Class ApplicationLineViewModelCollection
 
         Using DAL As New ApplicationLineProxy(UseMaster, False)
 
-            Dim LSRC As ServerModelListReplyContext(Of ApplicationLineModel) = Await DAL.GetApplicationLineListAsync(XperiosViewModel.IncludeArchive, Offset, Take)
+            Dim LSRC As ServerModelListReplyContext(Of ApplicationLineModel) = Await DAL.GetApplicationLineModelListAsync(XperiosViewModel.IncludeArchive, Offset, Take)
             ' The second argument is True only for the first page, when Offset is 0.
             Await LoadListAsync(LSRC, Offset = 0)
             SRC = LSRC.ToServerReplyContext
@@ -64,7 +64,7 @@ Partial Public Class ApplicationLineViewModelCollection
     End Function
 
     Public Async Function GetItemsByActivityRateAsync(ActivityRate As Guid, Optional IncludeApplicationLineDependantsMask As Integer = ApplicationLineDependantEnum.None) As Task(Of ServerModelListReplyContext(Of ApplicationLineModel))
-        Dim SRC = Await New ApplicationLineProxy(UseMaster, False).GetApplicationLineByActivityRateAsync(ActivityRate, IncludeApplicationLineDependantsMask)
+        Dim SRC = Await New ApplicationLineProxy(UseMaster, False).GetApplicationLineModelListByActivityRateAsync(ActivityRate, IncludeApplicationLineDependantsMask)
         Await LoadListAsync(SRC, True)
 
         If IsDependancyViewModel Then
@@ -77,7 +77,7 @@ Partial Public Class ApplicationLineViewModelCollection
     End Function
 
     Public Async Function GetItemsByApplicationIDAsync(ApplicationID As Guid, Optional IncludeApplicationLineDependantsMask As Integer = ApplicationLineDependantEnum.None) As Task(Of ServerModelListReplyContext(Of ApplicationLineModel))
-        Dim SRC = Await New ApplicationLineProxy(UseMaster, False).GetApplicationLineByApplicationIDAsync(ApplicationID, IncludeApplicationLineDependantsMask)
+        Dim SRC = Await New ApplicationLineProxy(UseMaster, False).GetApplicationLineModelListByApplicationIDAsync(ApplicationID, IncludeApplicationLineDependantsMask)
         Await LoadListAsync(SRC, True)
 
         If IsDependancyViewModel Then

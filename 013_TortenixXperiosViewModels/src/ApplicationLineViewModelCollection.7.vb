@@ -11,7 +11,7 @@ Partial Public Class ApplicationLineViewModelCollection
         Dim reply As ServerModelListReplyContext(Of ApplicationLineModel)
 
 
-        reply = Await New Tortenix.Xperios.DataProxy.ApplicationLineProxy(Me.UseMaster).GetApplicationLineByAuditionTimeSlotAsync(AuditionTimeSlot, IncludeApplicationLineDependantsMask)
+        reply = Await New Tortenix.Xperios.DataProxy.ApplicationLineProxy(Me.UseMaster).GetApplicationLineModelListByAuditionTimeSlotAsync(AuditionTimeSlot, IncludeApplicationLineDependantsMask)
         ' The list is filled before any lookups load, and the reply is returned to the caller as
         ' received.
         Await Me.LoadListAsync(reply)
@@ -31,7 +31,7 @@ Partial Public Class ApplicationLineViewModelCollection
         Dim reply As ServerModelListReplyContext(Of ApplicationLineModel)
 
 
-        reply = Await New Tortenix.Xperios.DataProxy.ApplicationLineProxy(Me.UseMaster).GetApplicationLineByBursary1Async(Bursary1, IncludeApplicationLineDependantsMask)
+        reply = Await New Tortenix.Xperios.DataProxy.ApplicationLineProxy(Me.UseMaster).GetApplicationLineModelListByBursary1Async(Bursary1, IncludeApplicationLineDependantsMask)
         Await Me.LoadListAsync(reply)
 
         If Not Me.IsDependancyViewModel Then

@@ -21,7 +21,7 @@ Partial Public Class ApplicationLineViewModelCollection
     Dim loader As New ApplicationLineProxy(Me.UseMaster, False)
     Dim replyContext As ServerModelListReplyContext(Of ApplicationLineModel)
     ' The dependants mask goes to the proxy unchanged, including the default of 0.
-    replyContext = Await loader.GetApplicationLineByBursary2Async(Bursary2, IncludeApplicationLineDependantsMask)
+    replyContext = Await loader.GetApplicationLineModelListByBursary2Async(Bursary2, IncludeApplicationLineDependantsMask)
     Await LoadListAsync(replyContext, True)
     ' Lookups are loaded only when this collection stands on its own, not when it is a
     ' dependency of another view model. This runs after the list load, so the list is already
@@ -41,7 +41,7 @@ Partial Public Class ApplicationLineViewModelCollection
     ' two in step.
     Dim loader As New ApplicationLineProxy(Me.UseMaster, False)
     Dim replyContext As ServerModelListReplyContext(Of ApplicationLineModel)
-    replyContext = Await loader.GetApplicationLineByContact1IDAsync(Contact1ID, IncludeApplicationLineDependantsMask)
+    replyContext = Await loader.GetApplicationLineModelListByContact1IDAsync(Contact1ID, IncludeApplicationLineDependantsMask)
     Await LoadListAsync(replyContext, True)
     If Not IsDependancyViewModel Then LookupsLoaded = Await LoadLookupsAsync()
     Return replyContext

@@ -250,7 +250,7 @@ Public Class AreaViewModel
     With result
       If Not .Success Then Return result
 
-      LKViewModel = New LKAreaViewModel With {.LKAreaModel = .Model}
+      LKViewModel = New LKAreaViewModel With {.LKAreaModel = result.Model}
       Await Me.LoadLookupsAsync()
       Return result
     End With
@@ -346,7 +346,7 @@ ExitSave:
             If LKAreaViewModelCollection IsNot Nothing AndAlso LKAreaViewModelCollection.VMLK IsNot Nothing Then
               ' The entry is matched by its Area key. If no entry matches, the list is left as it
               ' is.
-              Dim LK_Update As LKAreaViewModel = (From A In LKAreaViewModelCollection.VMLK Where A.Area = Me.Area).FirstOrDefault
+              Dim LK_Update As LKAreaViewModel = (From A In LKAreaViewModelCollection.VMLK Where A.ID = Me.Area).FirstOrDefault
               If LK_Update IsNot Nothing Then LK_Update.LKAreaModel = LK
             End If
 
@@ -360,7 +360,7 @@ ExitSave:
       Dim LK As LKAreaModel = Nothing
 
       If LKAreaViewModelCollection IsNot Nothing Then
-        LKItem = (From A In LKAreaViewModelCollection.VMLK Where A.Area = Me.Area).FirstOrDefault
+        LKItem = (From A In LKAreaViewModelCollection.VMLK Where A.ID = Me.Area).FirstOrDefault
         LK = LKItem.LKAreaModel
         LKAreaViewModelCollection.VMLK.Remove(LKItem)
 

@@ -341,7 +341,7 @@ Public Class BookerViewModel
                         End If
                     Else
                         If LKBookerViewModelCollection IsNot Nothing AndAlso LKBookerViewModelCollection.VMLK IsNot Nothing Then
-                            Dim LKBookerViewModel As LKBookerViewModel = LKBookerViewModelCollection.VMLK.Where(Function(x) x.Booker = Booker).FirstOrDefault
+                            Dim LKBookerViewModel As LKBookerViewModel = LKBookerViewModelCollection.VMLK.Where(Function(x) x.ID = Booker).FirstOrDefault
                             If LKBookerViewModel IsNot Nothing Then LKBookerViewModel.LKBookerModel = NewLKBooker
                         End If
                     End If
@@ -353,7 +353,7 @@ Public Class BookerViewModel
             Dim LKBookerViewModel As LKBookerViewModel = Nothing
             If LKBookerViewModelCollection Is Nothing Then
             Else
-                LKBookerViewModel = LKBookerViewModelCollection.VMLK.Where(Function(x) x.Booker = Booker).FirstOrDefault
+                LKBookerViewModel = LKBookerViewModelCollection.VMLK.Where(Function(x) x.ID = Booker).FirstOrDefault
                 Dim DeletedRow As LKBookerModel = LKBookerViewModel.LKBookerModel
                 LKBookerViewModelCollection.VMLK.Remove(LKBookerViewModel)
                 ' After removal, an empty filtered list clears the current item; otherwise the

@@ -373,7 +373,7 @@ Public Class BursaryViewModel
                             End If
                         Else '## Changed
                             If LKBursaryViewModelCollection IsNot Nothing AndAlso LKBursaryViewModelCollection.VMLK IsNot Nothing Then
-                                Dim LKBursaryViewModel As LKBursaryViewModel = LKBursaryViewModelCollection.VMLK.Where(Function(p) p.Bursary.Equals(Me.Bursary)).FirstOrDefault
+                                Dim LKBursaryViewModel As LKBursaryViewModel = LKBursaryViewModelCollection.VMLK.Where(Function(p) p.ID.Equals(Me.Bursary)).FirstOrDefault
                                 If LKBursaryViewModel IsNot Nothing Then
                                     LKBursaryViewModel.LKBursaryModel = LKBursaryModel
                                 End If
@@ -385,7 +385,7 @@ Public Class BursaryViewModel
         ElseIf ItemModel.WasDeleted Then
             Dim LKBursaryViewModel As LKBursaryViewModel = Nothing
             If LKBursaryViewModelCollection IsNot Nothing Then
-                LKBursaryViewModel = LKBursaryViewModelCollection.VMLK.Where(Function(p) p.Bursary.Equals(Me.Bursary)).FirstOrDefault
+                LKBursaryViewModel = LKBursaryViewModelCollection.VMLK.Where(Function(p) p.ID.Equals(Me.Bursary)).FirstOrDefault
                 Dim LKBursaryModel = LKBursaryViewModel.LKBursaryModel
                 LKBursaryViewModelCollection.VMLK.Remove(LKBursaryViewModel)
                 ' After the row is removed, the current item is cleared when the filtered list

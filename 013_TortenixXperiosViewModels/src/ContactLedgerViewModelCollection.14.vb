@@ -79,12 +79,12 @@ Partial Public Class ContactLedgerViewModelCollection
             Dim SubstitutionValues = $"{Recipient}|" &
                                      $"{AlertTime}|" &
                                      $"{NextPaymentTime}|" &
-                                     $"{WebPortalAddress(ProxyHelper.LiveOrTest, XperiosViewModel.CurrentCustomerModel.CustomerPrefix)}|" &
+                                     $"{WebPortal.WebPortalAddress(ProxyHelper.LiveOrTest, XperiosViewModel.CurrentCustomerModel.CustomerPrefix)}|" &
                                      $"{XperiosViewModel.CurrentConfiguration.BusinessName}|" &
                                      $"{EnquiryTelNo}|" &
                                      ReplyEmail
             'if exists get the index and update the subst value
-            Dim index = ContactActivityViewModelCollection.VmList.Where(Function(x) x.ItemModel.ScheduleID = .PaymentSchedule).FirstOrDefault()
+            Dim index = ContactActivityViewModelCollection.VmList.Where(Function(x) x.ItemModel IsNot Nothing AndAlso x.ItemModel.ContactActivityItemModels.Any(Function(i) i.LinkID.HasValue AndAlso i.LinkID.Value = .PaymentSchedule)).FirstOrDefault()
 
             If index IsNot Nothing Then
                 ' Only the first item of the existing activity is updated.
@@ -106,26 +106,22 @@ Partial Public Class ContactLedgerViewModelCollection
 
     End Function
 
+    ''' <summary>
+    ''' Queues the invoice link email (MessageContentTypeEnum.InvoiceLink) to the invoice's debtor as a contact
+    ''' activity; a debtor with no email address gets nothing.
+    ''' </summary>
     Public Async Function SendPrintInvoiceEmailAsync(ByVal DLInvoiceViewModel As DLInvoiceViewModel) As Task(Of ServerReplyContext)
-        Dim ServerReply As New ServerReplyContext
-        Dim ContactActivityProxy As New ContactActivityProxy
         With DLInvoiceViewModel
-            Await ContactActivityProxy.SendDueInvoiceEmailToUser(.Debtor, .Ledger)
-
+            If .Debtor_DebtorLK Is Nothing OrElse .Debtor_DebtorLK.Email = "" Then Return New ServerReplyContext
+            Dim ReplyEmail As String = If(XperiosViewModel.CurrentConfiguration.FromEmail = "", XperiosViewModel.CurrentUserModel.ContactModel.Email, XperiosViewModel.CurrentConfiguration.FromEmail)
+            Dim PortalLink As String = WebPortal.WebPortalAddress(ProxyHelper.LiveOrTest, XperiosViewModel.CurrentCustomerModel.CustomerPrefix)
+            Dim SubstitutionValues = $"{.Debtor_DisplayName}|{.TransNo}|{PortalLink}|{XperiosViewModel.CurrentConfiguration.BusinessName}|{XperiosViewModel.CurrentConfiguration.EnquiryTelNo}|{ReplyEmail}"
+            Return Await ContactActivityViewModelCollection.AddContactActivityViewModelAsync(XperiosViewModel.CurrentUserModel.UserID, ReplyEmail, .Debtor_DebtorLK.Email,
+                                                                   "Invoice " & .TransNo & " from " & XperiosViewModel.CurrentConfiguration.BusinessName,
+                                                                   MessageContentTemplateModel.MessageContentTypeEnum.InvoiceLink,
+                                                                   .Debtor, Nothing, Nothing, SubstitutionValues,
+                                                                   XperiosEnums.TransTypeEnum.DebtorLedgerInvoice, .TransID, Nothing, Nothing)
         End With
-
-
-    End Function
-
-    Public Async Function SendPrintCreditEmailAsync(ByVal DLInvoiceViewModel As DLInvoiceViewModel) As Task(Of ServerReplyContext)
-        Dim ServerReply As New ServerReplyContext
-        Dim ContactActivityProxy As New ContactActivityProxy
-        With DLInvoiceViewModel
-            Await ContactActivityProxy.SendCreditMemoToUser(.Debtor, .Ledger)
-
-        End With
-
-
     End Function
 
 #End Region

@@ -12,4 +12,9 @@ Partial Public Class ContactLedgerViewModelCollection
                 Case TabsEnum.SocietyTab
                     If _rootvm.CentreViewModel.SelectedTabIndex = SectionTabsEnum.Invoices Then Return True
 
+        'Save action
+        _tempvm.SaveAction = AddressOf ProcessReAllocateAction
+            Case "EmailCreditLink"
+                Return (Await SendPrintCreditEmailAsync(CType(CurrentListViewModel, DLInvoiceViewModel))).ToCommandReplyContext(True)
+
 End Class

@@ -38,11 +38,12 @@ Partial Public Class ContactLedgerViewModelCollection
             Case "EmailInvoiceLink"
                 Return (Await SendPrintInvoiceEmailAsync(CType(CurrentListViewModel, DLInvoiceViewModel))).ToCommandReplyContext(True)
 
-            Case "EmailCreditLink"
-                Return (Await SendPrintCreditEmailAsync(CType(CurrentListViewModel, DLInvoiceViewModel))).ToCommandReplyContext(True)
-
             Case "DeleteTransaction"
-                Return (Await DeleteAdjustmentAsync()).ToCommandReplyContext(True)
+                ' DeleteAdjustmentAsync deletes an invoice's related adjustment; other rows go to the base.
+                If TypeOf CurrentListViewModel Is DLInvoiceViewModel AndAlso TypeOf CType(CurrentListViewModel, DLInvoiceViewModel).CurrentRelatedTransaction Is DLAdjustmentViewModel Then
+                    Return (Await DeleteAdjustmentAsync()).ToCommandReplyContext(True)
+                End If
+                Return Await MyBase.ProcessCommandAsync(Param)
 
             Case "ResetItem"
                 Return (Await ResetItemAsync()).ToCommandReplyContext(True)
@@ -150,8 +151,6 @@ Partial Public Class ContactLedgerViewModelCollection
                                   DisplayContainerViewModel.FlyinPanelShow = False
                               End Sub
 
-        'Save action
-        _tempvm.SaveAction = AddressOf ProcessReAllocateAction
 
         ' The panel is assigned before it is shown, so the flyin opens on this dialog rather than
         ' the previous one.
@@ -193,7 +192,7 @@ Partial Public Class ContactLedgerViewModelCollection
                                   DisplayContainerViewModel.FlyinPanelShow = False
                               End Sub
 
-        _tempvm.SaveAction = AddressOf ProcessPostDLRefundRequest
+        _tempvm.SaveAction = Sub() ProcessPostDLRefundRequest(_tempvm)
         DisplayContainerViewModel.FlyinPanel = _dvm
         DisplayContainerViewModel.FlyinPanelShow = True
         _tempvm.ToolbarCoordinator.RefreshToolbarInline()
@@ -201,6 +200,28 @@ Partial Public Class ContactLedgerViewModelCollection
         Return New ServerReplyContext
 
     End Function
+
+    ''' <summary>
+    ''' The refund dialog's save: posts a pending refund request ("P") for the selected invoice through
+    ''' DLRefundProxy, adds it to the ledger, refreshes the invoice and debtor totals and closes the dialog.
+    ''' </summary>
+    Private Async Sub ProcessPostDLRefundRequest(PostDLRefundViewModel As PostDLRefundViewModel)
+        Dim _dlinvvm As DLInvoiceViewModel = CType(CurrentListViewModel, DLInvoiceViewModel)
+        Dim _refund As New DLRefundModel With {.TransID = Guid.NewGuid, .Debtor = _dlinvvm.Debtor, .InvoiceTransID = _dlinvvm.TransID,
+            .TransType = TransTypeEnum.DebtorLedgerRefund, .TransDate = PostDLRefundViewModel.TransDate, .TransValue = PostDLRefundViewModel.RefundValue,
+            .Narrative = PostDLRefundViewModel.Narrative, .CreatedBy = XperiosViewModel.CurrentUserModel.UserID, .Status = "P"}
+        Dim _reply = Await New DataProxy.DLRefundProxy().UpdateDLRefundModelListAsync(New List(Of DLRefundModel) From {_refund})
+        If Not _reply.Success Then
+            DisplayErrorMessage("Post Refund Request", _reply.ErrorContext, True, Nothing)
+            Return
+        End If
+        Dim _refundvm As New DLRefundViewModel(Me, True, _refund)
+        _dlinvvm.RaisePropertyChanged("RelatedTransactions")
+        _dlinvvm.RefreshInvoiceSummaryValues()
+        RefreshDebtorSummaryValues()
+        RaisePropertyChanged("FilteredLedgerList")
+        DisplayContainerViewModel.FlyinPanelShow = False
+    End Sub
 
 #End Region
 

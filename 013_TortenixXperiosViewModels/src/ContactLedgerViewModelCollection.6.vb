@@ -14,7 +14,7 @@ Partial Public Class ContactLedgerViewModelCollection
                 DirectCast(CurrentListViewModel, DLInvoiceViewModel).CurrentRelatedTransaction = DirectCast(CurrentListViewModel, DLInvoiceViewModel).RelatedTransactions.FirstOrDefault
 
                 For Each VmListSingle As IContactLedgerViewModel In Me.VmList.Where(Function(x)
-                                                                                        Return x.TransType = 100 AndAlso x.InvoiceTransID = CurrentListViewModel.InvoiceReplyTransID
+                                                                                        Return x.TransType = 100 AndAlso x.InvoiceTransID = CurrentListViewModel.TransID
                                                                                     End Function)
                     VmListSingle.AllocatedBaseColour = TortenixCoreEnums.StandardColoursEnum.ForegroundContrast4
                     ' The colour is set from outside the view model, so the change
@@ -45,7 +45,7 @@ Partial Public Class ContactLedgerViewModelCollection
 
         Await Me.DepositViewModelCollection.InitialiseDataloadAsync
 
-        Return Await DataLoadAsync()
+        Return Await MyBase.InitialiseDataloadAsync()
     End Function
 
 End Class

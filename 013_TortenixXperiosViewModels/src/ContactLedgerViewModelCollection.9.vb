@@ -68,12 +68,6 @@ Partial Public Class ContactLedgerViewModelCollection
 
 #Region "Priority Reallocation"
 
-    Private Async Function PostReallocationAsync(PostTransactionViewModel As PostTransactionViewModel) As Task(Of ServerReplyContext)
-        If PostTransactionViewModel Is Nothing Then Throw New ArgumentNullException
-
-        Dim lEx = CheckForBreakAsync()
-
-    End Function
 #End Region
 
 #End Region
@@ -113,7 +107,7 @@ Partial Public Class ContactLedgerViewModelCollection
 
 
                 Else
-                    Dim toTrans As DLTransactionViewModel = DirectCast(CurrentListViewModel, DLTransactionViewModel)
+                    Dim toTrans As ContactLedgerViewModel = DirectCast(CurrentListViewModel, ContactLedgerViewModel)
                     ' The ID is captured before it is cleared below, because the loop that follows
                     ' matches on it.
                     Dim lInvoiceID As Guid = toTrans.InvoiceTransID
@@ -224,6 +218,33 @@ Partial Public Class ContactLedgerViewModelCollection
 
 #End Region
 
+#End Region
+
+#Region "Payment Schedule"
+    ''' <summary>
+    ''' Finds the invoice's payment schedule (in the collection, else from the server), creates one for the
+    ''' invoice's debtor and term when it has none, and then rebalances it through AmendPaymentScheduleAsync.
+    ''' </summary>
+    Public Async Function CreateOrAddToPaymentScheduleAsync(DLInvoiceViewModel As DLInvoiceViewModel, PaymentScheduleAllocation As DLInvoiceViewModelCollection.PaymentScheduleAllocationEnum, SendEmail As Boolean, ScheduleAction As DLInvoiceViewModelCollection.ScheduleActionEnum) As Task(Of ServerReplyContext)
+        Dim lPS As PaymentScheduleViewModel = Nothing
+        If DLInvoiceViewModel.PaymentSchedule.HasValue Then
+            lPS = PaymentScheduleViewModelCollection.VmList.Where(Function(x) x.PaymentSchedule = DLInvoiceViewModel.PaymentSchedule.Value).FirstOrDefault
+            If lPS Is Nothing Then
+                Dim lReply = Await New DataProxy.PaymentScheduleProxy(UseMaster).GetPaymentScheduleModelAsync(DLInvoiceViewModel.PaymentSchedule.Value)
+                If Not lReply.Success Then Return lReply
+                If lReply.Model IsNot Nothing Then lPS = New PaymentScheduleViewModel(PaymentScheduleViewModelCollection, True, lReply.Model)
+            End If
+        End If
+        If lPS Is Nothing Then
+            lPS = New PaymentScheduleViewModel(PaymentScheduleViewModelCollection, True, New PaymentScheduleModel With {
+                .Debtor = DLInvoiceViewModel.Debtor,
+                .InvoiceType = If(DLInvoiceViewModel.InvoiceType, CByte(1)),
+                .AcademicYear = DLInvoiceViewModel.AcademicYear,
+                .AcademicYearTerm = DLInvoiceViewModel.AcademicYearTerm})
+            DLInvoiceViewModel.PaymentSchedule = lPS.PaymentSchedule
+        End If
+        Return Await AmendPaymentScheduleAsync(lPS, PaymentScheduleAllocation, SendEmail, ScheduleAction)
+    End Function
 #End Region
 
 End Class

@@ -246,7 +246,7 @@ Public Class CreditApprovalTaskViewModelCollection
     End Function
 
     Public Overrides Async Function ProcessTaskAsync(TaskViewModel As ITaskViewModel) As Task
-        Dim ContactLedgerViewModel As ContactLedgerViewModel = ContactLedgerViewModelCollection.ItemsViewModelList.Where(Function(x) x.TransID = TaskViewModel.ID).FirstOrDefault
+        Dim ContactLedgerViewModel As ContactLedgerViewModel = ContactLedgerViewModelCollection.VmList.Where(Function(x) x.TransID = TaskViewModel.ID).FirstOrDefault
     End Function
 
     ''' <summary>

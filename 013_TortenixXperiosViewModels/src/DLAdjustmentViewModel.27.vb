@@ -5,33 +5,6 @@ Imports Tortenix.Xperios.Models
 Partial Public Class DLAdjustmentViewModel
 
 
-    ''' <summary>
-    ''' Always returns True when it completes; a failure surfaces as an exception, never as False.
-    ''' </summary>
-    Public Async Function EnsureLookupsLoaded() As Task(Of Boolean)
-
-        Await LoadEnumsToList()
-        ' Set only after LoadEnumsToList finishes, so an exception there leaves LookupsLoaded
-        ' unchanged.
-        LookupsLoaded = True
-        Return True
-    End Function
-
-
-    ''' <summary>
-    ''' Called when the contact id is changed, 
-    ''' </summary>
-    Protected Overrides Async Function OnContactIDChanged() As Task
-        ' like the pupil id we need to ensure that we load the debtor lookup item as well. 
-        Await EnsureDebtor_DebtorLKLoadedAsync()
-
-
-    End Function
-
-    Protected Overrides Async Function OnPupilIDChanged() As Task
-        Await EnsurePupilID_PupilLKLoadedAsync()
-    End Function
-
     Private Async Function LoadPupilContactLookupAsync() As Task
         Dim reply As ServerLKModelReplyContext(Of LKContactModel) = Await New ContactProxy().ContactLookupItemAsync(PupilID.Value)
         If reply.Success Then

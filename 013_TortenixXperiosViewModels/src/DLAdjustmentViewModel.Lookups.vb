@@ -99,7 +99,7 @@ Partial Public Class DLAdjustmentViewModel
 			If Bootstrapper.IsDesignMode Then
 				Return False
 			Else
-				Return AcademicYear_AcademicYearLK?.OpenPupilProgression
+				Return AcademicYear_AcademicYearLK?.OpenProgression
 			End If
 		End Get
 	End Property

@@ -209,7 +209,7 @@ Partial Public Class DLInvoiceLineViewModel
     Public ReadOnly Property LedgerCode_LedgerCodeType As Integer
         Get
             ' Design mode shows Asset so the formatted text has a value to display.
-            If Bootstrapper.IsDesignMode Then Return TortenixDataModels.tblLedgerCode.LedgerCodeTypeEnum.Asset
+            If Bootstrapper.IsDesignMode Then Return LedgerCodeModel.LedgerCodeTypeEnum.Asset
             ' A missing ledger code lookup yields 0, which matches neither Asset nor Income.
             Return If(LedgerCode_LedgerCodeLK?.LedgerCodeType, 0)
         End Get
@@ -221,8 +221,8 @@ Partial Public Class DLInvoiceLineViewModel
             ' A user-supplied formatted value replaces the built-in type names.
             If UserGetFormattedValue("LedgerCode_LedgerCodeType", frmVal) Then Return frmVal
             Select Case LedgerCode_LedgerCodeType
-                Case TortenixDataModels.tblLedgerCode.LedgerCodeTypeEnum.Asset : Return "Asset"
-                Case TortenixDataModels.tblLedgerCode.LedgerCodeTypeEnum.Income : Return "Income"
+                Case LedgerCodeModel.LedgerCodeTypeEnum.Asset : Return "Asset"
+                Case LedgerCodeModel.LedgerCodeTypeEnum.Income : Return "Income"
                 ' Type 0 and any other unlisted code format as an empty string rather than raising
                 ' an error.
                 Case Else : Return ""

@@ -279,9 +279,7 @@ Partial Public Class DLInvoiceLineViewModel
                     ' Callers that need the current pupil should await
                     ' EnsurePupilID_PupilLKLoadedAsync first. ParentCollection and its
                     ' ParentUpdateableViewModel must be set whenever a load is started here.
-                    Task.Run(Async Function()
-                                 Await Me.ParentCollection.ParentUpdateableViewModel.EnsureLKLoadedAsync("PupilID_PupilLK", Me.PupilID)
-                             End Function)
+                    Task.Run(AddressOf EnsurePupilID_PupilLKLoadedAsync)
                 End If
             Else
                 ' Clearing PupilID also drops the cached lookup, so every PupilID_ value below
@@ -306,6 +304,23 @@ Partial Public Class DLInvoiceLineViewModel
             End If
         End Set
     End Property
+
+    ''' <summary>
+    ''' Loads the pupil lookup for PupilID; a lookup already held for this PupilID is kept.
+    ''' </summary>
+    Public Async Function EnsurePupilID_PupilLKLoadedAsync() As Task
+        If Me.PupilID Is Nothing Then Exit Function
+        If Me.m_PupilID_PupilLK IsNot Nothing AndAlso Me.m_PupilID_PupilLK.ID = Me.PupilID.Value Then Exit Function
+        Dim Reply = Await New PupilProxy(Me.UseMaster, False).PupilLookupItemAsync(Me.PupilID.Value)
+        If Not Reply.Success Then
+            BaseViewModel.DisplayErrorMessage("Lookup Pupil", Reply.ErrorContext, Nothing)
+            Exit Function
+        End If
+        Me.m_PupilID_PupilLK = New LKPupilViewModel With {.LKPupilModel = Reply.Model}
+        RaisePropertyChanged(NameOf(PupilID_PupilLK))
+        RaisePropertyChanged(NameOf(PupilID_DisplayName))
+        LookupPopulated(NameOf(PupilID_PupilLK))
+    End Function
     Public ReadOnly Property PupilID_DisplayName() As String
         Get
             If Bootstrapper.IsDesignMode Then

@@ -225,39 +225,39 @@ Public Partial Class DLInvoiceLineViewModel
                 ' flags were set in, and the separator goes in only once something has been
                 ' appended. For example, a value holding the CentreTuition and Exams flags formats
                 ' as "Centre Tuition And Exams", and a value of 0 formats as "".
-                If Remission_ServiceTypeCategoryGroup And ServiceTypeCategory.CentreTuition Then
+                If Remission_ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.CentreTuition Then
                     If Remission_ServiceTypeCategoryGroup_Formatted <> "" Then Remission_ServiceTypeCategoryGroup_Formatted &= " And "
                     Remission_ServiceTypeCategoryGroup_Formatted &= "Centre Tuition"
                 End If
-                If Remission_ServiceTypeCategoryGroup And ServiceTypeCategory.Exams Then
+                If Remission_ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.Exams Then
                     If Remission_ServiceTypeCategoryGroup_Formatted <> "" Then Remission_ServiceTypeCategoryGroup_Formatted &= " And "
                     Remission_ServiceTypeCategoryGroup_Formatted &= "Exams"
                 End If
-                If Remission_ServiceTypeCategoryGroup And ServiceTypeCategory.ResourceHire Then
+                If Remission_ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.ResourceHire Then
                     If Remission_ServiceTypeCategoryGroup_Formatted <> "" Then Remission_ServiceTypeCategoryGroup_Formatted &= " And "
                     Remission_ServiceTypeCategoryGroup_Formatted &= "Resource Hire"
                 End If
-                If Remission_ServiceTypeCategoryGroup And ServiceTypeCategory.SchoolTuition Then
+                If Remission_ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.SchoolTuition Then
                     If Remission_ServiceTypeCategoryGroup_Formatted <> "" Then Remission_ServiceTypeCategoryGroup_Formatted &= " And "
                     Remission_ServiceTypeCategoryGroup_Formatted &= "School Tuition"
                 End If
-                If Remission_ServiceTypeCategoryGroup And ServiceTypeCategory.Studies Then
+                If Remission_ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.Studies Then
                     If Remission_ServiceTypeCategoryGroup_Formatted <> "" Then Remission_ServiceTypeCategoryGroup_Formatted &= " And "
                     Remission_ServiceTypeCategoryGroup_Formatted &= "Studies"
                 End If
-                If Remission_ServiceTypeCategoryGroup And ServiceTypeCategory.Auditions Then
+                If Remission_ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.Auditions Then
                     If Remission_ServiceTypeCategoryGroup_Formatted <> "" Then Remission_ServiceTypeCategoryGroup_Formatted &= " And "
                     Remission_ServiceTypeCategoryGroup_Formatted &= "Auditions"
                 End If
-                If Remission_ServiceTypeCategoryGroup And ServiceTypeCategory.HomeTuition Then
+                If Remission_ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.HomeTuition Then
                     If Remission_ServiceTypeCategoryGroup_Formatted <> "" Then Remission_ServiceTypeCategoryGroup_Formatted &= " And "
                     Remission_ServiceTypeCategoryGroup_Formatted &= "HomeTuition"
                 End If
-                If Remission_ServiceTypeCategoryGroup And ServiceTypeCategory.Events Then
+                If Remission_ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.Events Then
                     If Remission_ServiceTypeCategoryGroup_Formatted <> "" Then Remission_ServiceTypeCategoryGroup_Formatted &= " And "
                     Remission_ServiceTypeCategoryGroup_Formatted &= "Events"
                 End If
-                If Remission_ServiceTypeCategoryGroup And ServiceTypeCategory.GroupMembership Then
+                If Remission_ServiceTypeCategoryGroup And RemissionModel.ServiceTypeCategoryGroupEnum.GroupMembership Then
                     If Remission_ServiceTypeCategoryGroup_Formatted <> "" Then Remission_ServiceTypeCategoryGroup_Formatted &= " And "
                     Remission_ServiceTypeCategoryGroup_Formatted &= "Group Membership"
                 End If

@@ -1045,10 +1045,13 @@ Public Partial Class DLInvoiceLineViewModel
 #End Region
 
     ''' <summary>
-    ''' Every write throws. Unlike the TransValue setter, a caller or binding that sets Status
-    ''' on a line gets an exception, not a message.
+    ''' A line reads its invoice's status. Every write throws. Unlike the TransValue setter, a
+    ''' caller or binding that sets Status on a line gets an exception, not a message.
     ''' </summary>
-    Public Overrides WriteOnly Property Status As String
+    Public Overrides Property Status As String
+        Get
+            Return Me.DLInvoiceViewModel?.Status
+        End Get
         Set(ByVal value As String)
             Throw New Exception("Invalid attempt to set Status on DLInvoiceViewModel")
         End Set

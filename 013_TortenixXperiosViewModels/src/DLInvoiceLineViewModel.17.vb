@@ -197,12 +197,6 @@ Public Partial Class DLInvoiceLineViewModel
            End Set
        End Property
 
-       ReadOnly Property OrgGrossFee_Formatted As String
-           Get
-               Return String.Format("{0:c}", OrgGrossFee)
-           End Get
-       End Property
-
        ''' <summary>
        ''' This is the invoice's total payments, not this line's, and it requires
        ''' DLInvoiceViewModel to be set.
@@ -262,11 +256,7 @@ Public Partial Class DLInvoiceLineViewModel
                    ' lookup and returns "" for now. The callback sets LKPupilContactViewModel,
                    ' whose setter raises PupilName and PupilName_Visible so bindings read the
                    ' name again.
-                   Task.Run(Async Function()
-                                Await GetLKContactViewModelAsync(ContactID:=PupilID, Callback:=Sub(lkpa As LKContactViewModel)
-                                                                                                   LKPupilContactViewModel = lkpa
-                                                                                               End Sub)
-                            End Function)
+                   Task.Run(AddressOf LoadPupilContactAsync)
 
                End If
 
@@ -274,6 +264,18 @@ Public Partial Class DLInvoiceLineViewModel
 
            End Get
        End Property
+
+       ''' <summary>
+       ''' Loads the pupil's contact; on failure the existing LKPupilContactViewModel is left unchanged.
+       ''' </summary>
+       Public Async Function LoadPupilContactAsync() As Task
+           Dim reply As ServerLKModelReplyContext(Of LKContactModel) = Await New Tortenix.Xperios.DataProxy.ContactProxy().ContactLookupItemAsync(PupilID.Value)
+           If reply.Success Then
+               LKPupilContactViewModel = New LKContactViewModel With {.LKContactModel = reply.Model}
+           Else
+               BaseViewModel.DisplayErrorMessage("Get Pupil Details", reply.ErrorContext, True, Nothing)
+           End If
+       End Function
 
        ''' <summary>
        ''' This reads PupilName, so checking visibility can also start the background contact
@@ -355,7 +357,7 @@ Public Partial Class DLInvoiceLineViewModel
 		'to populate properties like FeeLineModelList
 		'***************************************************************
 
-           Return Await ContactLedgerModel.EnsureLedgerItemModelLoadedAsync(Me)
+           Return Await EnsureItemLoadedAsync()
 
        End Function
 

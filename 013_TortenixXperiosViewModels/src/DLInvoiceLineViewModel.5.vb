@@ -1066,6 +1066,34 @@ Partial Public Class DLInvoiceLineViewModel
         End Get
     End Property
 
+    ''' <summary>
+    ''' The line's multi-activity and sibling discount types and values stand on its lookup model
+    ''' only (DLInvoiceLineModel has no such columns); without a lookup they read Nothing or 0.
+    ''' </summary>
+    Public ReadOnly Property MultiDiscountType As String
+        Get
+            Return LKDLInvoiceLineViewModel?.MultiDiscountType
+        End Get
+    End Property
+
+    Public ReadOnly Property MultiDiscountValue As Single
+        Get
+            Return If(LKDLInvoiceLineViewModel?.MultiDiscountValue, 0)
+        End Get
+    End Property
+
+    Public ReadOnly Property SiblingDiscountType As String
+        Get
+            Return LKDLInvoiceLineViewModel?.SiblingDiscountType
+        End Get
+    End Property
+
+    Public ReadOnly Property SiblingDiscountValue As Single
+        Get
+            Return If(LKDLInvoiceLineViewModel?.SiblingDiscountValue, 0)
+        End Get
+    End Property
+
 #End Region
 
 End Class

@@ -8,6 +8,14 @@ Partial Public Class DLInvoiceLineViewModel
 #Region "Navigation"
 #Region "tblServiceType"
 
+    <VSEditor("tblServiceType", "ServiceTypeSubTitle", MaxLength:=100)>
+    Public ReadOnly Property ServiceType_ServiceTypeSubTitle As String
+        Get
+            If Bootstrapper.IsDesignMode Then Return "(ServiceTypeSubTitle Value)"
+            Return ServiceType_ServiceTypeLK?.ServiceTypeSubTitle
+        End Get
+    End Property
+
     Public ReadOnly Property ServiceType_ServiceTypeSubTitle_Visible As Boolean
         Get
             Select Case UserCodeCheckVisibility("ServiceType_ServiceTypeSubTitle")

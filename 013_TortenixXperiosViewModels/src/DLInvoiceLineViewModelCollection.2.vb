@@ -16,7 +16,7 @@ Partial Public Class DLInvoiceLineViewModelCollection
             If Not oReply.Success Then Return oReply.ToServerReplyContext
 
             For Each iModel As LKDLInvoiceLineModel In oReply.ModelList
-                If Not ClearList AndAlso Me.VmList.Any(Function(x) DirectCast(x, DLInvoiceLineViewModel).Uuid = iModel.Uuid) Then Continue For
+                If Not ClearList AndAlso Me.VmList.Any(Function(x) DirectCast(x, DLInvoiceLineViewModel).TransLineID = iModel.TransLineID) Then Continue For
                 Await New DLInvoiceLineViewModel(Me, True, Nothing, New LKDLInvoiceLineViewModel With {.LKDLInvoiceLineModel = iModel}, False).InitialiseDataloadAsync
             Next
             Return New ServerReplyContext
@@ -35,7 +35,7 @@ Partial Public Class DLInvoiceLineViewModelCollection
             If Not oReply.Success Then Return oReply.ToServerReplyContext
 
             For Each iModel As LKDLInvoiceLineModel In oReply.ModelList
-                If Not ClearList AndAlso Me.VmList.Any(Function(x) DirectCast(x, DLInvoiceLineViewModel).Uuid = iModel.Uuid) Then Continue For
+                If Not ClearList AndAlso Me.VmList.Any(Function(x) DirectCast(x, DLInvoiceLineViewModel).TransLineID = iModel.TransLineID) Then Continue For
                 Await New DLInvoiceLineViewModel(Me, True, Nothing, New LKDLInvoiceLineViewModel With {.LKDLInvoiceLineModel = iModel}, False).InitialiseDataloadAsync
             Next
             Return New ServerReplyContext
@@ -54,7 +54,7 @@ Partial Public Class DLInvoiceLineViewModelCollection
             If Not oReply.Success Then Return oReply.ToServerReplyContext
 
             For Each iModel As LKDLInvoiceLineModel In oReply.ModelList
-                If Not ClearList AndAlso Me.VmList.Any(Function(x) DirectCast(x, DLInvoiceLineViewModel).Uuid = iModel.Uuid) Then Continue For
+                If Not ClearList AndAlso Me.VmList.Any(Function(x) DirectCast(x, DLInvoiceLineViewModel).TransLineID = iModel.TransLineID) Then Continue For
                 Await New DLInvoiceLineViewModel(Me, True, Nothing, New LKDLInvoiceLineViewModel With {.LKDLInvoiceLineModel = iModel}, False).InitialiseDataloadAsync
             Next
             Return New ServerReplyContext
@@ -73,7 +73,7 @@ Partial Public Class DLInvoiceLineViewModelCollection
             If Not oReply.Success Then Return oReply.ToServerReplyContext
 
             For Each iModel As LKDLInvoiceLineModel In oReply.ModelList
-                If Not ClearList AndAlso Me.VmList.Any(Function(x) DirectCast(x, DLInvoiceLineViewModel).Uuid = iModel.Uuid) Then Continue For
+                If Not ClearList AndAlso Me.VmList.Any(Function(x) DirectCast(x, DLInvoiceLineViewModel).TransLineID = iModel.TransLineID) Then Continue For
                 Await New DLInvoiceLineViewModel(Me, True, Nothing, New LKDLInvoiceLineViewModel With {.LKDLInvoiceLineModel = iModel}, False).InitialiseDataloadAsync
             Next
             Return New ServerReplyContext

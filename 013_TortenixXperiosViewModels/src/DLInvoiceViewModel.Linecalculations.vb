@@ -213,7 +213,7 @@ Partial Public Class DLInvoiceLineViewModel
             LKActivityRateChargeModelList = New List(Of LKActivityRateChargeModel)
 
             Using ARChargeProxy As New ActivityRateChargeProxy
-                Dim ARChargeReply As ServerLKModelListReplyContext(Of LKActivityRateChargeModel) = Await ARChargeProxy.ActivityRateChargeLookupByActivityRateAsync(ActivityRateID)
+                Dim ARChargeReply As ServerLKModelListReplyContext(Of LKActivityRateChargeModel) = Await ARChargeProxy.ActivityRateChargeLookupByActivityRateAsync(ActivityRate)
                 ' On failure the list stays empty but is not Nothing, so later calls will not
                 ' retry the fetch.
                 If Not ARChargeReply.Success Then

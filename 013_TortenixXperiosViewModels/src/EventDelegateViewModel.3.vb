@@ -597,6 +597,34 @@ Partial Public Class EventDelegateViewModel
 
 #End Region
 
+#Region "Offer and Invite"
+
+    ''' <summary>
+    ''' Resends the event offer (toolbar ReOffer): reloads the delegate and sends the offer email again.
+    ''' The email reads its sender details from the delegate's own service type.
+    ''' </summary>
+    Public Async Function DefineAndReInviteAsync(ServiceType As LKServiceTypeViewModel) As Task(Of ServerReplyContext)
+        Dim Reply = Await EnsureItemLoadedAsync()
+        If Not Reply.Success Then Return Reply
+        Await ParentCollection.PublishEventOfferEmailAsync(Me)
+        Return Reply
+    End Function
+
+    ''' <summary>
+    ''' Invites the delegate from the waiting list (toolbar ReInvite): status "I" (Invited from Waiting List),
+    ''' invited today, and the offer email goes to the debtor or booker.
+    ''' </summary>
+    Public Async Function ReInviteAsync(ServiceType As LKServiceTypeViewModel, ActivityDsc As String) As Task(Of ServerReplyContext)
+        Dim Reply = Await EnsureItemLoadedAsync()
+        If Not Reply.Success Then Return Reply
+        Status = "I"
+        InviteDate = Date.Now.Date
+        Await ParentCollection.PublishEventOfferEmailAsync(Me)
+        Return Reply
+    End Function
+
+#End Region
+
 
 #End Region
 

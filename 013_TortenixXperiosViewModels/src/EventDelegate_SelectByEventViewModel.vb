@@ -71,7 +71,7 @@ Public Class EventDelegate_SelectByEventViewModel
 
 #Region "--- Property  ---------------------------------------------------------------"
 
-  <VSEditor(NameOf(tblPupil), NameOf(ViewModels.EventDelegate_SelectByEventViewModel.DOB))>
+  <VSEditor("tblPupil", NameOf(ViewModels.EventDelegate_SelectByEventViewModel.DOB))>
   Public Property DOB As Date?
     Get
       If Bootstrapper.IsDesignMode = True Then
@@ -220,7 +220,7 @@ Public Class EventDelegate_SelectByEventViewModel
 
 #Region "--- Property  --------------------------------------------------------------"
 
-  <VSEditor(NameOf(tblEventDelegate), NameOf(ViewModels.EventDelegate_SelectByEventViewModel.EventDelegate))>
+  <VSEditor("tblEventDelegate", NameOf(ViewModels.EventDelegate_SelectByEventViewModel.EventDelegate))>
   Public Property EventDelegate As Guid
     Get
       If Bootstrapper.IsDesignMode = True Then
@@ -327,7 +327,7 @@ Public Class EventDelegate_SelectByEventViewModel
 
 #Region "--- Property  -----------------------------------------------------------"
 
-  <VSEditor(NameOf(tblEventDelegate), NameOf(ViewModels.EventDelegate_SelectByEventViewModel.FinishDate))>
+  <VSEditor("tblEventDelegate", NameOf(ViewModels.EventDelegate_SelectByEventViewModel.FinishDate))>
   Public Property FinishDate As Date?
     Get
       If Bootstrapper.IsDesignMode = True Then
@@ -460,7 +460,7 @@ Public Class EventDelegate_SelectByEventViewModel
   ''' <summary>
   ''' The editor limits the email to 100 characters.
   ''' </summary>
-  <VSEditor(NameOf(tblContact), NameOf(ViewModels.EventDelegate_SelectByEventViewModel.ParentGuardianEmail), MaxLength:=100)>
+  <VSEditor("tblContact", NameOf(ViewModels.EventDelegate_SelectByEventViewModel.ParentGuardianEmail), MaxLength:=100)>
   Public Property ParentGuardianEmail As String
     Get
       If Bootstrapper.IsDesignMode = True Then
@@ -567,7 +567,7 @@ Public Class EventDelegate_SelectByEventViewModel
   ''' <summary>
   ''' The editor limits the mobile number to 20 characters.
   ''' </summary>
-  <VSEditor(NameOf(tblContact), NameOf(ViewModels.EventDelegate_SelectByEventViewModel.ParentGuardianMobile), MaxLength:=20)>
+  <VSEditor("tblContact", NameOf(ViewModels.EventDelegate_SelectByEventViewModel.ParentGuardianMobile), MaxLength:=20)>
   Public Property ParentGuardianMobile As String
     Get
       If Bootstrapper.IsDesignMode = True Then
@@ -668,7 +668,7 @@ Public Class EventDelegate_SelectByEventViewModel
   ''' <summary>
   ''' The editor limits the first name to 30 characters.
   ''' </summary>
-  <VSEditor(NameOf(tblContact), NameOf(ViewModels.EventDelegate_SelectByEventViewModel.PupilFirstName), MaxLength:=30)>
+  <VSEditor("tblContact", NameOf(ViewModels.EventDelegate_SelectByEventViewModel.PupilFirstName), MaxLength:=30)>
   Public Property PupilFirstName As String
     Get
       If Bootstrapper.IsDesignMode = True Then
@@ -763,7 +763,7 @@ Public Class EventDelegate_SelectByEventViewModel
 
 #Region "--- Property  --------------------------------------------------------------"
 
-  <VSEditor(NameOf(tblPupil), NameOf(ViewModels.EventDelegate_SelectByEventViewModel.PupilID))>
+  <VSEditor("tblPupil", NameOf(ViewModels.EventDelegate_SelectByEventViewModel.PupilID))>
   Public Property PupilID As Guid
     Get
       If Bootstrapper.IsDesignMode = True Then
@@ -852,7 +852,7 @@ Public Class EventDelegate_SelectByEventViewModel
 
 #Region "--- Value --- Read / Write --- With / Without Model  --------------------"
 
-  <VSEditor(NameOf(tblContact), NameOf(ViewModels.EventDelegate_SelectByEventViewModel.PupilLastName), MaxLength:=30)>
+  <VSEditor("tblContact", NameOf(ViewModels.EventDelegate_SelectByEventViewModel.PupilLastName), MaxLength:=30)>
   Public Property PupilLastName As String
     Get
       If Bootstrapper.IsDesignMode = True Then
@@ -950,7 +950,7 @@ Public Class EventDelegate_SelectByEventViewModel
   ''' <summary>
   ''' The editor limits Status to a single character.
   ''' </summary>
-  <VSEditor(NameOf(tblEventDelegate), NameOf(ViewModels.EventDelegate_SelectByEventViewModel.Status), MaxLength:=1)>
+  <VSEditor("tblEventDelegate", NameOf(ViewModels.EventDelegate_SelectByEventViewModel.Status), MaxLength:=1)>
   Public Property Status As String
     Get
       If Bootstrapper.IsDesignMode = True Then

@@ -9,7 +9,7 @@ Partial Public Class ExamSessionApplicantViewModel
 
   'Debt Allowance Date.
   <VSEditor("tblDebtor", "DebtAllowanceDate")>
-  Public ReadOnly Property Debtor_DebtAllowanceDate As [Date]?
+  Public ReadOnly Property Debtor_DebtAllowanceDate As Date?
     Get
       ' VB converts this sample string to a Date at run time with the current culture's date
       ' parsing. The parse therefore depends on the culture the designer runs under.
@@ -477,7 +477,7 @@ Partial Public Class ExamSessionApplicantViewModel
   End Property
 
   <VSEditor("tblDebtor", "DDStartDate")>
-  Public ReadOnly Property [Debtor_DDStartDate] As [Date]?
+  Public ReadOnly Property [Debtor_DDStartDate] As Date?
     Get
       If Bootstrapper.IsDesignMode Then Return "01-Jan-2000"
       Return Debtor_DebtorLK?.DDStartDate
@@ -531,7 +531,7 @@ Partial Public Class ExamSessionApplicantViewModel
   End Property
 
   <VSEditor("tblDebtor", "DDNextPaymentDate")>
-  Public ReadOnly Property [Debtor_DDNextPaymentDate] As [Date]?
+  Public ReadOnly Property [Debtor_DDNextPaymentDate] As Date?
     Get
       If Bootstrapper.IsDesignMode Then Return "01-Jan-2000"
       Return Debtor_DebtorLK?.DDNextPaymentDate

@@ -89,7 +89,7 @@ Public Class LKActivityCancelReasonViewModelCollection : Inherits LKBaseViewMode
         ' -1 reselects the current entry by ID. Any other value indexes the filtered list, not
         ' VMLK.
         If Index = -1 Then
-            Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(i) i.ID = CurrentViewModelLK.ID).FirstOrDefault)
+            Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(i) i.ID = CurrentLKModel.ID).FirstOrDefault)
         Else
             Await SetCurrentLKViewModelAsync(VMFilteredLK(Index))
         End If

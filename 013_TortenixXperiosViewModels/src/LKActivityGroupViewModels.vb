@@ -49,7 +49,7 @@ Public Class LKActivityGroupViewModelCollection
         If Index = -1 Then
             ' An index of -1 means reselect by SelectedID, not by position. If that ID is
             ' absent from the filtered list, Nothing is passed on.
-            Await SetCurrentLKViewModelAsync(Me.VMFilteredLK.Where(Function(x) x.ID = Me.SelectedID).FirstOrDefault)
+            Await SetCurrentLKViewModelAsync(Me.VMFilteredLK.Where(Function(x) x.ID = CurrentLKModel?.ID).FirstOrDefault)
         Else
             ' An index outside the filtered list gives Nothing through ElementAtOrDefault, not
             ' an exception.
@@ -84,7 +84,7 @@ Public Class LKActivityGroupViewModelCollection
                         Return r.Take(XperiosViewModel.LookupTakeNo)
 
                     Else
-                        Return r.Where(Function(l) l.ArchiveFilter(XperiosViewModel.IncludeArchive)).Take(XperiosViewModel.LookupTakeNo)
+                        Return r.Where(Function(l) Not l.Archive).Take(XperiosViewModel.LookupTakeNo)
                     End If
                 Else
                     If XperiosViewModel.IncludeArchive = True Then
@@ -92,7 +92,7 @@ Public Class LKActivityGroupViewModelCollection
                     .Where(Function(x) x.ActivityGroupDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(XperiosViewModel.LookupTakeNo)
                     Else
                         Return VMLK _
-                    .Where(Function(x) x.ArchiveFilter(XperiosViewModel.IncludeArchive) AndAlso x.ActivityGroupDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(XperiosViewModel.LookupTakeNo)
+                    .Where(Function(x) Not x.Archive AndAlso x.ActivityGroupDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(XperiosViewModel.LookupTakeNo)
                     End If
                 End If
 

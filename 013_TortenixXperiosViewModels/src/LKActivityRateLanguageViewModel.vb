@@ -134,20 +134,13 @@ Public Class LKActivityRateLanguageViewModel
 
 #Region "Model Property Wrappers"
 
-    Public Overrides Property ID As Guid
+    Public Overrides ReadOnly Property ID As Guid
         Get
             ' In design mode, or with no model, the ID is the empty GUID.
             If Bootstrapper.IsDesignMode OrElse
                 Me.LKActivityRateLanguageModel Is Nothing Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Return Me.LKActivityRateLanguageModel.ID
         End Get
-        Set(value As Guid)
-            ' Without a model the value is dropped. An equal value raises no change notification.
-            If Bootstrapper.IsDesignMode OrElse
-                Me.LKActivityRateLanguageModel Is Nothing OrElse value = Me.LKActivityRateLanguageModel.ID Then Return
-            Me.LKActivityRateLanguageModel.ID = value
-            RaisePropertyChanged("ID")
-        End Set
     End Property
 
     Public ReadOnly Property ActivityRateLanguage_Label As String

@@ -22,16 +22,13 @@ Public Class LKAssessmentViewModel
         End Set
     End Property
 
-    Public Overrides Property ID As Guid
+    Public Overrides ReadOnly Property ID As Guid
         Get
             ' Design mode or a missing model gives a fixed ID instead of reading a model that
             ' is not there.
             If Bootstrapper.IsDesignMode OrElse LKAssessmentModel Is Nothing Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Return LKAssessmentModel.ID
         End Get
-        Set(ByVal value As Guid)
-
-        End Set
     End Property
 
     Public ReadOnly Property Assessment_Label() As String
@@ -179,14 +176,11 @@ Public Class LKAssessmentViewModel
         End Get
     End Property
 
-    Public Overrides Property Archive() As Boolean
+    Public Overrides ReadOnly Property Archive() As Boolean
         Get
             If Bootstrapper.IsDesignMode OrElse LKAssessmentModel Is Nothing Then Return False
             Return LKAssessmentModel.Archive
         End Get
-        Set(ByVal value As Boolean)
-
-        End Set
     End Property
     Public ReadOnly Property Archive_Label() As String
         Get

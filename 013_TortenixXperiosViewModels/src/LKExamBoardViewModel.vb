@@ -131,7 +131,7 @@ Public Class LKExamBoardViewModelCollection
             ' Index -1 picks the first filtered item whose ID differs from the current one, so
             ' a repeat auto-select moves off the current item; if none qualifies, Nothing is
             ' passed.
-            Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) CurrentLK Is Nothing OrElse x.ID <> CurrentLK.ID).FirstOrDefault)
+            Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) CurrentLKModel Is Nothing OrElse x.ID <> CurrentLKModel.ID).FirstOrDefault)
         Else
             ' Index counts positions in the filtered view, not in VMLK.
             Await SetCurrentLKViewModelAsync(VMFilteredLK(Index))

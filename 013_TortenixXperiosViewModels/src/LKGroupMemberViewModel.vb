@@ -2379,4 +2379,60 @@ Public Class LKGroupMemberViewModel
         Return New ServerReplyContext
     End Function
 
+    ' The membership's amounts as the lookup model carries them; the progressed-from groups read them.
+    Public ReadOnly Property Subsidy As Guid?
+        Get
+            If Bootstrapper.IsDesignMode = True OrElse LKGroupMemberModel Is Nothing Then Return Nothing
+            Return LKGroupMemberModel.Subsidy
+        End Get
+    End Property
+    Public ReadOnly Property RemissionAmt As Decimal
+        Get
+            If Bootstrapper.IsDesignMode = True OrElse LKGroupMemberModel Is Nothing Then Return 0
+            Return LKGroupMemberModel.RemissionAmt
+        End Get
+    End Property
+    Public ReadOnly Property SubsidyAmt As Decimal
+        Get
+            If Bootstrapper.IsDesignMode = True OrElse LKGroupMemberModel Is Nothing Then Return 0
+            Return LKGroupMemberModel.SubsidyAmt
+        End Get
+    End Property
+    Public ReadOnly Property MultiDiscountType As String
+        Get
+            If Bootstrapper.IsDesignMode = True OrElse LKGroupMemberModel Is Nothing Then Return ""
+            Return LKGroupMemberModel.MultiDiscountType
+        End Get
+    End Property
+    Public ReadOnly Property MultiDiscountValue As Single
+        Get
+            If Bootstrapper.IsDesignMode = True OrElse LKGroupMemberModel Is Nothing Then Return 0
+            Return LKGroupMemberModel.MultiDiscountValue
+        End Get
+    End Property
+    Public ReadOnly Property MultiDiscount As Decimal
+        Get
+            If Bootstrapper.IsDesignMode = True OrElse LKGroupMemberModel Is Nothing Then Return 0
+            Return LKGroupMemberModel.MultiDiscount
+        End Get
+    End Property
+    Public ReadOnly Property SiblingDiscountType As String
+        Get
+            If Bootstrapper.IsDesignMode = True OrElse LKGroupMemberModel Is Nothing Then Return ""
+            Return LKGroupMemberModel.SiblingDiscountType
+        End Get
+    End Property
+    Public ReadOnly Property SiblingDiscountValue As Single
+        Get
+            If Bootstrapper.IsDesignMode = True OrElse LKGroupMemberModel Is Nothing Then Return 0
+            Return LKGroupMemberModel.SiblingDiscountValue
+        End Get
+    End Property
+    Public ReadOnly Property SiblingDiscount As Decimal
+        Get
+            If Bootstrapper.IsDesignMode = True OrElse LKGroupMemberModel Is Nothing Then Return 0
+            Return LKGroupMemberModel.SiblingDiscount
+        End Get
+    End Property
+
 End Class

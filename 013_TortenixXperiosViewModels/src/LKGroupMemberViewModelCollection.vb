@@ -57,7 +57,7 @@ Partial Public Class LKGroupMemberViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        Dim vm = Me.VMLK.Where(Function(x) x.Model.ID = ID).FirstOrDefault
+        Dim vm = Me.VMLK.Where(Function(x) x.ID = ID).FirstOrDefault
         vm.LookupChanged("")
     End Sub
 

@@ -22,15 +22,13 @@ Public Class LKIssueAreaViewModel
             RaisePropertyChanged("LKIssueAreaModel")
         End Set
     End Property
-    Public Overrides Property ID As Guid
+    Public Overrides ReadOnly Property ID As Guid
         Get
             ' Design mode or a missing model gives the empty GUID; the setter discards its value,
             ' so ID always comes from the model.
             If Bootstrapper.IsDesignMode OrElse Me.LKIssueAreaModel Is Nothing Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Return LKIssueAreaModel.ID
         End Get
-        Set(value As System.Guid)
-        End Set
     End Property
     Public ReadOnly Property IssueArea_Label As String
         Get

@@ -28,7 +28,7 @@ Public Class LKIssueKnownViewModelCollection
                         If XperiosViewModel.IncludeArchive Then
                             Return lkf.Take(XperiosViewModel.LookupTakeNo)
                         Else
-                            Return lkf.Where(Function(x) x.Archive Is Nothing).Take(XperiosViewModel.LookupTakeNo)
+                            Return lkf.Where(Function(x) Not x.Archive).Take(XperiosViewModel.LookupTakeNo)
                         End If
                     Else
                         ' When GetFilteredLKList returns Nothing, matching falls back to a
@@ -36,7 +36,7 @@ Public Class LKIssueKnownViewModelCollection
                         If XperiosViewModel.IncludeArchive Then
                             Return VMLK.Where(Function(x) x.IssueDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(XperiosViewModel.LookupTakeNo)
                         Else
-                            Return VMLK.Where(Function(x) x.IssueDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso x.Archive Is Nothing).Take(XperiosViewModel.LookupTakeNo)
+                            Return VMLK.Where(Function(x) x.IssueDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso Not x.Archive).Take(XperiosViewModel.LookupTakeNo)
                         End If
                     End If
                 Catch ex As Exception

@@ -124,9 +124,9 @@ Public Class LKPayScaleViewModelCollection
     Public Overrides Async Function SetSelectedAsync(Index As Integer) As Task
 
         If Index = -1 Then
-            ' Index -1 selects by the collection's current ID instead of by position, looking
-            ' only within the filtered view.
-            Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.ID = ID).FirstOrDefault)
+            ' Index -1 reselects the current lookup item by its ID, looking only within the
+            ' filtered view.
+            Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.ID = CurrentLKModel?.ID).FirstOrDefault)
         Else
             'Set Selected LK Item
             Await SetCurrentLKViewModelAsync(VMFilteredLK(Index))

@@ -27,7 +27,7 @@ Public Class LKResourceGroupViewModelCollection
             If XperiosViewModel.IncludeArchive Then
               Return result.Take(XperiosViewModel.LookupTakeNo)
             Else
-              Return result.Where(Function(x) x.ArchiveDsc Is Nothing OrElse x.ArchiveDsc.IsNullOrEmptyString).Take(XperiosViewModel.LookupTakeNo)
+              Return result.Where(Function(x) Not x.Archive).Take(XperiosViewModel.LookupTakeNo)
             End If
           Else
             If XperiosViewModel.IncludeArchive Then
@@ -36,7 +36,7 @@ Public Class LKResourceGroupViewModelCollection
                                 End Function).Take(XperiosViewModel.LookupTakeNo)
             Else
               Return VMLK.Where(Function(x)
-                                  Return x.ResourceGroupDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso x.ArchiveDsc.IsNullOrEmptyString
+                                  Return x.ResourceGroupDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso Not x.Archive
                                 End Function).Take(XperiosViewModel.LookupTakeNo)
             End If
           End If

@@ -20,15 +20,12 @@ Public Class LKUserGroupRightViewModel
         End Set
     End Property
 
-    Public Overrides Property ID As Guid
+    Public Overrides ReadOnly Property ID As Guid
         Get
             ' The setter ignores its value, so ID always comes from the model.
             If Bootstrapper.IsDesignMode OrElse LKUserGroupRightModel Is Nothing Then Return Guid.Parse("00000000-0000-0000-0000-000000000000")
             Return LKUserGroupRightModel.ID
         End Get
-        Set(value As Guid)
-
-        End Set
     End Property
 
     Public ReadOnly Property UserGroupRight_Label As String

@@ -1473,7 +1473,7 @@ Partial Public Class LibraryItemViewModel
     Public ReadOnly Property DefaultFolder As String
         Get
             ' The second argument is True only when the data manager runs as a remote user.
-            Return Bootstrapper.PlatformHelper.ApplicationDataFolder("Xperios", DataProxy.ProxyHelper.DataMgrInstance = DataEnums.DataMgrInstanceEnum.RemoteUser)
+            Return Bootstrapper.PlatformHelper.ApplicationDataFolder("Xperios", ProxyHelper.DataMgrInstance = DataEnums.DataMgrInstanceEnum.RemoteUser)
         End Get
     End Property
 
@@ -2010,7 +2010,7 @@ Partial Public Class LibraryItemViewModel
                                 Not LKLibraryItemViewModelCollection.VMLK Is Nothing Then
                             Dim MainLk As LKLibraryItemViewModel =
                                 LKLibraryItemViewModelCollection.VMLK.Where(
-                                    Function(x) x.LibraryItem = LibraryItem).FirstOrDefault
+                                    Function(x) x.ID = LibraryItem).FirstOrDefault
                             If Not MainLk Is Nothing Then
                                 MainLk.LKLibraryItemModel = LKLibraryItemModelx
                             End If
@@ -2026,7 +2026,7 @@ Partial Public Class LibraryItemViewModel
             If Not LKLibraryItemViewModelCollection Is Nothing Then
                 'Remove LK from List, set New current, Mark Deleted
                 RemoveLK = LKLibraryItemViewModelCollection.VMLK.
-                                Where(Function(x) x.LibraryItem = LibraryItem).
+                                Where(Function(x) x.ID = LibraryItem).
                                 FirstOrDefault
                 Dim LKObject As LKLibraryItemModel = RemoveLK.LKLibraryItemModel
                 ' The entry is removed before a new selection is made. An empty filtered list

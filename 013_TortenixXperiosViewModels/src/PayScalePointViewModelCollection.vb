@@ -8,7 +8,6 @@ Imports System
 Partial Public Class PayScalePointViewModelCollection
     Inherits ListBaseViewModelCollection(Of PayScalePointViewModel)
 
-#If PLAT_UWP OrElse PLAT_MAUI OrElse PLAT_WASM Then
     '	Constructor
     Public Sub New(ByVal RootViewModel As IUpdateableViewModel, ByVal ParentViewModel As IUpdateableViewModel, Optional ByVal IsDependancyViewModel As Boolean = True)
         Me.SetRootViewModel(RootViewModel)
@@ -20,7 +19,6 @@ Partial Public Class PayScalePointViewModelCollection
         ' Called last, once the root, parent and flags above are set.
         Me.InitialiseViewModel()
     End Sub
-#End If
 
 
 #Region "UI Labels"

@@ -485,7 +485,7 @@ Partial Public Class PayScaleViewModel
                         End If
                     Else
                         If LKPayScaleViewModelCollection IsNot Nothing AndAlso LKPayScaleViewModelCollection.VMLK IsNot Nothing Then
-                            Dim existingLkVm As LKPayScaleViewModel = LKPayScaleViewModelCollection.VMLK.Where(AddressOf MatchesUpdatedLookup).FirstOrDefault()
+                            Dim existingLkVm As LKPayScaleViewModel = LKPayScaleViewModelCollection.VMLK.Where(Function(x) x.ID = PayScale).FirstOrDefault()
                             If existingLkVm IsNot Nothing Then
                                 existingLkVm.LKPayScaleModel = lkModel
                             End If
@@ -496,7 +496,7 @@ Partial Public Class PayScaleViewModel
         ElseIf ItemModel.WasDeleted() Then
             Dim deletedLkVm As LKPayScaleViewModel = Nothing
             If LKPayScaleViewModelCollection IsNot Nothing Then
-                deletedLkVm = LKPayScaleViewModelCollection.VMLK.Where(AddressOf MatchesDeletedLookup).FirstOrDefault()
+                deletedLkVm = LKPayScaleViewModelCollection.VMLK.Where(Function(x) x.ID = PayScale).FirstOrDefault()
                 Dim deletedLkModel As LKPayScaleModel = deletedLkVm.LKPayScaleModel
                 LKPayScaleViewModelCollection.VMLK.Remove(deletedLkVm)
                 ' After removal the current lookup is cleared when the filtered list is empty,

@@ -1490,7 +1490,7 @@ Partial Public Class ProspectusViewModel
                             Await LKProspectusViewModelCollection.SetCurrentLKViewModelAsync(NewLKViewModel)
                         End If
                     ElseIf LKProspectusViewModelCollection IsNot Nothing AndAlso LKProspectusViewModelCollection.VMLK IsNot Nothing Then
-                        Dim ExistingLKViewModel As LKProspectusViewModel = LKProspectusViewModelCollection.VMLK.Where(AddressOf MatchesSavedProspectus).FirstOrDefault()
+                        Dim ExistingLKViewModel As LKProspectusViewModel = LKProspectusViewModelCollection.VMLK.Where(Function(x) x.ID = Prospectus).FirstOrDefault()
                         If ExistingLKViewModel IsNot Nothing Then
                             ExistingLKViewModel.LKProspectusModel = LKModel
                         End If
@@ -1503,7 +1503,7 @@ Partial Public Class ProspectusViewModel
                 ' The lookup entry is removed before the sync delete. When the filtered list is
                 ' then empty the current entry is cleared; otherwise the selection is reset with
                 ' -1.
-                DeletedLKViewModel = LKProspectusViewModelCollection.VMLK.Where(AddressOf MatchesDeletedProspectus).FirstOrDefault()
+                DeletedLKViewModel = LKProspectusViewModelCollection.VMLK.Where(Function(x) x.ID = Prospectus).FirstOrDefault()
                 LKProspectusViewModelCollection.VMLK.Remove(DeletedLKViewModel)
                 If LKProspectusViewModelCollection.VMFilteredLK.Count() = 0 Then
                     Await LKProspectusViewModelCollection.SetCurrentLKViewModelAsync(Nothing)

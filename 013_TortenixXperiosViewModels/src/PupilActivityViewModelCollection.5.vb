@@ -18,6 +18,25 @@ Partial Public Class PupilActivityViewModelCollection
     ''' <payload>The command payload</payload>
     ''' <returns>A reply context containing a response to the command.</returns>
     Public Overrides Async Function ProcessCommandAsync(ByVal Param As Object) As Task(Of CommandReplyContext)
+        ' Toolbar keys of DefineMenuToolBar come as strings: each goes to its handler, any other to the base.
+        If TypeOf Param Is String Then
+            Select Case CStr(Param)
+                Case "ResourceReturn"
+                    Return (Await ResourceReturnAsync(CType(CurrentListViewModel, HireViewModel))).ToCommandReplyContext(True)
+                Case "ReOffer"
+                    Return (Await ReOfferAsync()).ToCommandReplyContext(True)
+                Case "ReInvite"
+                    Return (Await ReInviteAsync()).ToCommandReplyContext(True)
+                Case "EditStartDate"
+                    Return (Await EditStartDateAsync()).ToCommandReplyContext(True)
+                Case "UpdateStartDate"
+                    Return (Await UpdateStartDateAsync()).ToCommandReplyContext(True)
+                Case "RequestAcceptance"
+                    Return (Await RequestAcceptanceAsync()).ToCommandReplyContext(True)
+                Case Else
+                    Return Await MyBase.ProcessCommandAsync(Param)
+            End Select
+        End If
         Dim ReplyContext As CommandReplyContext
         ' A non-null Param that is not a CommandParameterModel makes the CType below throw, so
         ' only a null Param gets the missing-parameter reply.

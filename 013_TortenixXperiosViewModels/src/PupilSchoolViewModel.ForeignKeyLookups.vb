@@ -38,4 +38,15 @@ Partial Public Class PupilSchoolViewModel
         End Set
     End Property
 
+    Public ReadOnly Property SchoolID_DisplayName As String
+        Get
+            If Bootstrapper.IsDesignMode Then
+                Return "(DisplayName)"
+            Else
+                ' Nothing when no lookup entry is linked or loaded.
+                Return SchoolID_SchoolLK?.DisplayName
+            End If
+        End Get
+    End Property
+
 End Class

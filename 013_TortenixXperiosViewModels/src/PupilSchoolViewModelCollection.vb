@@ -418,11 +418,11 @@ Public Class PupilSchoolViewModelCollection
                 ServerReply = Await vm.BeforeUpdateProcessUserCodeAsync
                 If ServerReply.Success = False Then Return ServerReply
             Next
-            If IsAddedModifiedOrDeletedListRequired = True Then
+            If VmList.Any(Function(x) x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.IsUpdateRequired(ObjectStateAction)) Then
                 '   ========================================================
                 '   Call Before Update User Code
                 '   ========================================================
-                For Each vm In VmList.Where(Function(x) x.IsUpdateRequired(ObjectStateAction)).ToList
+                For Each vm In VmList.Where(Function(x) x.ItemModelBase.IsUpdateRequired(ObjectStateAction)).ToList
                     ServerReply = Await vm.BeforeUpdateUserCodeAsync
                     If ServerReply.Success = False Then Return ServerReply
                 Next
@@ -431,7 +431,7 @@ Public Class PupilSchoolViewModelCollection
                 '   Update Added and Modified Records
                 '   ********************************************************
                 '   Create List
-                For Each vm In VmList.Where(Function(PupilSchoolViewModel) PupilSchoolViewModel.IsUpdateRequired(ObjectStateAction)).Select(Function(PupilSchoolViewModel) PupilSchoolViewModel.ItemModel).ToList
+                For Each vm In VmList.Where(Function(PupilSchoolViewModel) PupilSchoolViewModel.ItemModelBase.IsUpdateRequired(ObjectStateAction)).Select(Function(PupilSchoolViewModel) PupilSchoolViewModel.ItemModel).ToList
                     UpdateModelList.Add(vm)
                 Next
                 '   Update List
@@ -497,7 +497,7 @@ Public Class PupilSchoolViewModelCollection
             '   ========================================================
             '   Call After Update User Code
             '   ========================================================
-            For Each vm In VmList.Where(Function(x) x.WasAddedOrModifiedOrDeleted)
+            For Each vm In VmList.Where(Function(x) x.ItemModelBase.WasAddedOrModifiedOrDeleted)
                 ServerReply = Await vm.AfterUpdateUserCodeAsync
                 If ServerReply.Success = False Then Return ServerReply
             Next
@@ -519,9 +519,9 @@ Public Class PupilSchoolViewModelCollection
         Next
         ' ToList takes a copy so deleted items can be removed from VmList inside the loop.
         ' AcceptAllChanges runs first, and removal depends on the ObjectState it leaves behind.
-        For Each vm In VmList.Where(Function(x) If(CType(x, BaseViewModel) IsNot Nothing AndAlso CType(x, BaseViewModel).ItemModelBase IsNot Nothing, CType(x, BaseViewModel).ItemModelBase.WasAddedOrModifiedOrDeleted, False)).ToList
-            CType(vm, BaseViewModel).ItemModel.AcceptAllChanges()
-            If CType(vm, BaseViewModel).ItemModel.ObjectState = ObjectStateEnum.Deleted Then VmList.Remove(vm)
+        For Each vm In VmList.Where(Function(x) If(x IsNot Nothing AndAlso x.ItemModelBase IsNot Nothing, x.ItemModelBase.WasAddedOrModifiedOrDeleted, False)).ToList
+            vm.ItemModel.AcceptAllChanges()
+            If vm.ItemModel.ObjectState = ObjectStateEnum.Deleted Then VmList.Remove(vm)
         Next
 
         '   ========================================================

@@ -727,7 +727,7 @@ Partial Public Class ReleaseNoteViewModel
 
                     Else
                         If Not LKReleaseNoteViewModelCollection Is Nothing AndAlso Not LKReleaseNoteViewModelCollection.VMLK Is Nothing Then
-                            Dim LKReleaseNoteViewModel As LKReleaseNoteViewModel = LKReleaseNoteViewModelCollection.VMLK.Where(AddressOf nts).FirstOrDefault
+                            Dim LKReleaseNoteViewModel As LKReleaseNoteViewModel = LKReleaseNoteViewModelCollection.VMLK.Where(Function(x) x.ID = ReleaseNote).FirstOrDefault
 
                             If Not LKReleaseNoteViewModel Is Nothing Then
                                 LKReleaseNoteViewModel.LKReleaseNoteModel = LKReleaseNoteModel1
@@ -743,7 +743,7 @@ Partial Public Class ReleaseNoteViewModel
 
             Dim LKReleaseNoteViewModel As LKReleaseNoteViewModel = Nothing
             If Not LKReleaseNoteViewModelCollection Is Nothing Then
-                LKReleaseNoteViewModel = LKReleaseNoteViewModelCollection.VMLK.Where(AddressOf ntt).FirstOrDefault
+                LKReleaseNoteViewModel = LKReleaseNoteViewModelCollection.VMLK.Where(Function(x) x.ID = ReleaseNote).FirstOrDefault
                 Dim LKReleaseNoteModel As LKReleaseNoteModel = LKReleaseNoteViewModel.LKReleaseNoteModel
 
                 LKReleaseNoteViewModelCollection.VMLK.Remove(LKReleaseNoteViewModel)

@@ -680,7 +680,7 @@ Public Class ReportLevelViewModel
       Dim GetLookupServerModelReply As ServerLKModelReplyContext(Of LKReportLevelModel) = Await ReportLevelProxy.ReportLevelLookupItemAsync(ID)
       With GetLookupServerModelReply
         If .Success Then
-          LKViewModel = New LKReportLevelViewModel With {.LKReportLevelModel = .Model}
+          LKViewModel = New LKReportLevelViewModel With {.LKReportLevelModel = GetLookupServerModelReply.Model}
 
           Await LoadLookupsAsync()
           '</LOADEXTRACTLOOKUPITEM>

@@ -61,10 +61,10 @@ Partial Public Class SLAHistoryViewModel
     Public Async Function EnsureActivityPlan_ActivityPlanLKLoadedAsync() As System.Threading.Tasks.Task
         If Me.ActivityPlan IsNot Nothing Then
             ' Without ConfigureAwait, this resumes on the caller's context. On a failed reply,
-            ' ActivityPlanLK keeps its previous value.
-            Dim replyContext As ServerLKModelReplyContext(Of LKActivityPlanModel) = Await (New ActivityPlanProxy(UseMaster, False)).ActivityPlanLKAsync(Me.ActivityPlan)
+            ' ActivityPlan_ActivityPlanLK keeps its previous value.
+            Dim replyContext As ServerLKModelReplyContext(Of LKActivityPlanModel) = Await (New ActivityPlanProxy(UseMaster, False)).ActivityPlanLookupItemAsync(Me.ActivityPlan)
             If replyContext.Success Then
-                Me.ActivityPlanLK = New LKActivityPlanViewModel() With {.LKActivityPlanModel = CType(replyContext.Model, LKActivityPlanModel)}
+                Me.ActivityPlan_ActivityPlanLK = New LKActivityPlanViewModel() With {.LKActivityPlanModel = CType(replyContext.Model, LKActivityPlanModel)}
             End If
         End If
     End Function
@@ -73,7 +73,7 @@ Partial Public Class SLAHistoryViewModel
     Public Async Function EnsureHireID_HireLKLoadedAsync() As System.Threading.Tasks.Task
         If Me.HireID IsNot Nothing Then
             ' On a failed reply, HireID_HireLK keeps its previous value.
-            Dim replyContext As ServerLKModelReplyContext(Of LKHireModel) = Await (New HireProxy(UseMaster, False)).HireLKAsync(Me.HireID)
+            Dim replyContext As ServerLKModelReplyContext(Of LKHireModel) = Await (New HireProxy(UseMaster, False)).HireLookupItemAsync(Me.HireID)
             If replyContext.Success Then
                 Me.HireID_HireLK = New LKHireViewModel() With {.LKHireModel = CType(replyContext.Model, LKHireModel)}
             End If

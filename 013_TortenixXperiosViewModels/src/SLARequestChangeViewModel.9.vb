@@ -87,22 +87,5 @@ Partial Public Class SLARequestChangeViewModel
     End Function
 #End Region
 #Region "Ensure Lookup Loaded Function"
-    Public Async Function EnsureActivityPlan_ActivityPlanLKLoadedAsync() As Task
-
-        Dim ActivityPlanData As ServerLKModelReplyContext(Of LKActivityPlanModel) = Await Me.ActivityPlansForSchoolLKAsync(Me.SchoolID)
-
-    End Function
-
-    Public Async Function EnsureContactID_ContactLKLoadedAsync() As Task
-
-        Dim ContactIDData As ServerLKModelReplyContext(Of LKContactModel) = Await Me.ContactsForSchoolLKAsync(Me.SchoolID)
-
-    End Function
-
-    Public Async Function EnsureSchoolID_SchoolLKLoadedAsync() As Task
-
-        Dim SchoolIDData As ServerLKModelReplyContext(Of LKSchoolModel) = Await Me.UsersCurrentSchoolsLKAsync()
-
-    End Function
 #End Region
 End Class

@@ -36,8 +36,7 @@ Partial Public Class StudyMemberViewModel
 
 
 	Public Async Function SaveAsync() As Task(Of ServerReplyContext) Implements ITaskPanelViewModel.SaveAsync
-		Await SaveStudyMemberAsync()
-		Return New ServerReplyContext
+		Return Await SaveStudyMemberAsync()
 	End Function
 
 	''' <summary>

@@ -123,15 +123,17 @@ Public Partial Class StudyMemberViewModel
 #Region " Properties "
 
 
-    Public Async Function SaveStudyMemberAsync() As Task
+    Public Async Function SaveStudyMemberAsync() As Task(Of ServerReplyContext)
         ' Unmodified members are not sent to the server. A failed save is shown to the user and
-        ' not returned to the caller.
+        ' returned to the caller.
         If Me.Modified Then
             Dim response As ServerReplyContext = Await Me.SaveDataAsync
             If Not response.Success Then
                 DisplayErrorMessage("Save Study Member", response.ErrorContext, Nothing)
             End If
+            Return response
         End If
+        Return New ServerReplyContext
     End Function
 
 

@@ -128,7 +128,7 @@ Partial Public Class StudyViewModel
                 For Each lItem As StudyMemberViewModel In StudyMemberViewModelCollection.VmList
                     Dim lLoadItemResult = Await lItem.GetStudyMemberItemViewModelsAsync(True)
                     Dim lActiveItems = (From Item1 In lItem.StudyMemberItemViewModelCollection.VmList
-                                        Select off(Item1)).Count
+                                        Select Item1).Count
                     ' Any member with a count above zero blocks the removal, and nothing is
                     ' changed.
                     If lActiveItems > 0 Then

@@ -1022,7 +1022,7 @@ Partial Public Class StudyViewModel
     ''' <summary>
     ''' Provide a pre-filtered lookup list for use in comboboxes, list selectors etc.
     ''' </summary>
-    Public Overrides Function GetAvailableLK(Of ListType As {Class, IBaseViewModel})() As IEnumerable(Of ListType)
+    Public Overrides Function GetAvailableLK(Of ListType As ILKBaseViewModel)() As IEnumerable(Of ListType)
 
         Select Case GetType(ListType)
             Case GetType(LKServiceTypeViewModel)

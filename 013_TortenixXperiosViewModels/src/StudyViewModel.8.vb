@@ -134,9 +134,10 @@ Partial Public Class StudyViewModel
         If LKViewModel IsNot Nothing Then Return New ServerReplyContext
 
         Using ap = New StudyProxy(UseMaster, False)
-            With Await ap.StudyLookupItemAsync(ID)
+            Dim LookupReply = Await ap.StudyLookupItemAsync(ID)
+            With LookupReply
                 If .Success Then
-                    LKViewModel = New LKStudyViewModel With {.LKStudyModel = .Model}
+                    LKViewModel = New LKStudyViewModel With {.LKStudyModel = LookupReply.Model}
                     Await LoadLookupsAsync()
                 End If
 

@@ -110,7 +110,7 @@ Partial Public Class StudyWB
 				Return False
 			End If
 
-			Dim st As LKServiceTypeModel = result.ModelList.FirstOrDefault(Function(ctx) ctx.ServiceType = Tortenix.Xperios.Core.ServiceTypes.Study)
+			Dim st As LKServiceTypeModel = result.ModelList.FirstOrDefault(Function(ctx) ctx.ServiceTypeCategory = 9)
 
 			If st IsNot Nothing Then
 				Parent.StudyServiceType = st.ServiceType
@@ -233,7 +233,7 @@ Partial Public Class StudyWB
 			End If
 
 			If Me.CentreName <> "" Then
-				Dim CentreEx As ImportCentre = Centre.Where(Function(ctx) ctx.CentreID = Me.CentreID).FirstOrDefault
+				Dim CentreEx As ImportCentre = Centre.Where(Function(ctx) CType(ctx, ImportCentre).CentreID = Me.CentreID).FirstOrDefault
 				If CentreEx IsNot Nothing Then
 					Me.CentreID = CentreEx.CentreID
 				Else
@@ -259,7 +259,7 @@ Partial Public Class StudyWB
 			End If
 
 			Try
-				Dim study1 As ImportStudy = Study.Where(Function(ctx) ctx.StudyDsc = Me.StudyName).FirstOrDefault
+				Dim study1 As ImportStudy = Study.Where(Function(ctx) CType(ctx, ImportStudy).StudyDsc = Me.StudyName).FirstOrDefault
 
 				If study1 IsNot Nothing Then
 					Me.StudyID = study1.StudyID
@@ -285,7 +285,7 @@ Partial Public Class StudyWB
 			End Try
 
 			Try
-				Dim sItem As ImportStudyItem = StudyItem.Where(Function(ctx) ctx.StudyItemDsc = Me.StudyItemDsc).FirstOrDefault
+				Dim sItem As ImportStudyItem = StudyItem.Where(Function(ctx) CType(ctx, ImportStudyItem).StudyItemDsc = Me.StudyItemDsc).FirstOrDefault
 
 				If sItem IsNot Nothing Then
 					Me.StudyItemID = sItem.StudyItemID
@@ -313,7 +313,7 @@ Partial Public Class StudyWB
 				Return False
 			End Try
 
-			Dim act As ImportActivity = Activity.Where(Function(ctx) ctx.Activity = Me.ActivityID).FirstOrDefault
+			Dim act As ImportActivity = Activity.Where(Function(ctx) CType(ctx, ImportActivity).Activity = Me.ActivityID).FirstOrDefault
 			If act IsNot Nothing Then
 				Me.ActivityID = act.Activity
 			Else
@@ -333,7 +333,7 @@ Partial Public Class StudyWB
 				Activity.Add(act2)
 			End If
 
-			Dim plan As ImportActivityPlan = ActivityPlan.Where(Function(ctx) ctx.ActivityPlan = Me.ActivityPlan).FirstOrDefault
+			Dim plan As ImportActivityPlan = ActivityPlan.Where(Function(ctx) CType(ctx, ImportActivityPlan).ActivityPlan = Me.ActivityPlan).FirstOrDefault
 			If plan IsNot Nothing Then
 				Me.ActivityPlan = plan.ActivityPlan
 			Else
@@ -379,7 +379,7 @@ Partial Public Class StudyWB
 			End If
 
 			Try
-				Dim Rel As ImportRelationshipType = Relationship.Where(Function(ctx) ctx.RelationshipTypeDsc = Me.Relationship).FirstOrDefault
+				Dim Rel As ImportRelationshipType = Relationship.Where(Function(ctx) CType(ctx, ImportRelationshipType).RelationshipTypeDsc = Me.Relationship).FirstOrDefault
 				If Rel IsNot Nothing Then
 					Me.RelationshipType = Rel.RelationshipType
 				Else
@@ -400,7 +400,7 @@ Partial Public Class StudyWB
 					Relationship.Add(rel1)
 				End If
 
-				Dim pa As ImportParent = Parents.Where(Function(ctx) ctx.ParentID = Me.ParentID).FirstOrDefault
+				Dim pa As ImportParent = Parents.Where(Function(ctx) CType(ctx, ImportParent).ParentID = Me.ParentID).FirstOrDefault
 				If pa IsNot Nothing Then
 					Me.ParentID = pa.ParentID
 				Else
@@ -430,7 +430,7 @@ Partial Public Class StudyWB
 			End Try
 
 			Try
-				Dim deb As ImportDebtor = Debtor.Where(Function(ctx) ctx.Debtor = Me.DebtorID).FirstOrDefault
+				Dim deb As ImportDebtor = Debtor.Where(Function(ctx) CType(ctx, ImportDebtor).Debtor = Me.DebtorID).FirstOrDefault
 				If deb IsNot Nothing Then
 					Me.DebtorID = deb.Debtor
 				Else
@@ -458,7 +458,7 @@ Partial Public Class StudyWB
 			End Try
 
 			Try
-				Dim p As ImportPupil = Pupil.Where(Function(ctx) ctx.PupilID = Me.PupilID).FirstOrDefault
+				Dim p As ImportPupil = Pupil.Where(Function(ctx) CType(ctx, ImportPupil).PupilID = Me.PupilID).FirstOrDefault
 				If p IsNot Nothing Then
 					Me.PupilID = p.PupilID
 				Else
@@ -547,7 +547,7 @@ Partial Public Class StudyWB
 				' first row has Cost 100, Bursary1Amt 20 and DiscountAmt 5, giving GoodsValue
 				' 75 and TransValue 100. A second row with Cost 30 raises these to 105 and
 				' 130.
-				Dim st As ImportStudyMember = StudyMember.Where(Function(ctx) ctx.StudyID = Me.StudyID AndAlso ctx.PupilID = Me.PupilID).FirstOrDefault
+				Dim st As ImportStudyMember = StudyMember.Where(Function(ctx) CType(ctx, ImportStudyMember).StudyID = Me.StudyID AndAlso CType(ctx, ImportStudyMember).PupilID = Me.PupilID).FirstOrDefault
 				If st IsNot Nothing Then
 					Me.StudyMemberID = st.StudyMemberID
 					Me.InvoiceTransID = st.InvoiceTransID
@@ -583,7 +583,7 @@ Partial Public Class StudyWB
 						' the start of the academic year built from the year number and the
 						' configured starting month.
 						Dim newInv As New ImportInvoice() With {.TransID = Me.InvoiceTransID, .InvoiceHeading = Me.StudyName, .AcademicYear = Parent.AcademicYearViewModel.AcademicYear,
-															.Debtor = Me.DebtorID, .InvoiceType = 1, .Status = "N", .TransDate = AcademicYearStarts(Parent.AcademicYearViewModel.AcademicYearNo, XperiosViewModel.CurrentConfiguration.StartAcademicYearMonth),
+															.Debtor = Me.DebtorID, .InvoiceType = 1, .Status = "N", .TransDate = CoreFunctions.AcademicYearStarts(Parent.AcademicYearViewModel.AcademicYearNo, XperiosViewModel.CurrentConfiguration.StartAcademicYearMonth),
 															.GoodsValue = Me.Cost - (Me.Bursary1Amt + Me.Bursary2Amt + Me.DiscountAmt),
 															.OutstandingBalance = Me.OutstandingBalance,
 															.Bursary1ID = Me.Bursary1ID, .Bursary2ID = Me.Bursary2ID, .Bursary1Amt = Me.Bursary1Amt, .Bursary2Amt = Me.Bursary2Amt, .DiscountDsc = Me.DiscountDsc, .DiscountAmt = Me.DiscountAmt,

@@ -51,9 +51,9 @@ Partial Public Class TeacherViewModel
                 Me.AreaLK = New List(Of LKAreaViewModel)
             End If
             Me.RaisePropertyChanged(NameOf(AvailableAreaLK))
-            ' The shown area name is raised together with its list, so the screen reads the
-            ' name again once the list is set.
-            Me.RaisePropertyChanged(NameOf(Area_DisplayName))
+            ' The chosen area is raised together with its list, so the screen reads the
+            ' choice again once the list is set.
+            Me.RaisePropertyChanged(NameOf(Area_AreaLK))
 
             Dim lkAssess = Await (New AssessmentProxy(UseMaster, False)).AssessmentLookupAsync("").ConfigureAwait(False)
             Dim bmpAssess As New List(Of LKAssessmentViewModel)
@@ -78,7 +78,7 @@ Partial Public Class TeacherViewModel
                 Me.FacultyLK = New List(Of LKFacultyViewModel)
             End If
             Me.RaisePropertyChanged(NameOf(AvailableFacultyLK))
-            Me.RaisePropertyChanged(NameOf(Faculty_DisplayName))
+            Me.RaisePropertyChanged(NameOf(Faculty_FacultyLK))
 
             Dim lkJobRole = Await (New JobRoleProxy(UseMaster, False)).JobRoleLookupAsync("").ConfigureAwait(False)
             Dim bmpJobRole As New List(Of LKJobRoleViewModel)
@@ -91,7 +91,7 @@ Partial Public Class TeacherViewModel
                 Me.JobRoleLK = New List(Of LKJobRoleViewModel)
             End If
             Me.RaisePropertyChanged(NameOf(AvailableJobRoleLK))
-            Me.RaisePropertyChanged(NameOf(JobRole_DisplayName))
+            Me.RaisePropertyChanged(NameOf(JobRole_JobRoleLK))
 
             ' Line managers are filled from the teacher lookup and stored in TeacherLK.
             Dim lkLineManager = Await (New TeacherProxy(UseMaster, False)).TeacherLookupAsync("").ConfigureAwait(False)
@@ -105,7 +105,7 @@ Partial Public Class TeacherViewModel
                 Me.TeacherLK = New List(Of LKTeacherViewModel)
             End If
             Me.RaisePropertyChanged(NameOf(AvailableTeacherLK))
-            Me.RaisePropertyChanged(NameOf(LineManager_DisplayName))
+            Me.RaisePropertyChanged(NameOf(LineManager_TeacherLK))
 
             Dim lkTeachingContract = Await (New TeachingContractProxy(UseMaster, False)).TeachingContractLookupAsync("").ConfigureAwait(False)
             Dim bmpTeachingContract As New List(Of LKTeachingContractViewModel)

@@ -893,7 +893,7 @@ Partial Public Class TeacherViewModel
                 If Me.ChangePropertyValue(Me.ItemModel.LineManager, value, NameOf(LineManager)) = True Then
                     RaisePropertyChanged(NameOf(LineManager))
                     RaisePropertyChanged(NameOf(LineManager_Visible))
-                    RaisePropertyChanged(NameOf(LineManager_LineManagerLK))
+                    RaisePropertyChanged(NameOf(LineManager_TeacherLK))
                 End If
 
                 Me.PropertyModified(NameOf(LineManager), currentValue, True)

@@ -58,6 +58,7 @@ Public Partial Class TuitionApplicantViewModel
                     End If
                 End If
                 Threading.Tasks.Task.Run(Async Function() As Task
+                                             Await GetActivityPlan_ActivityPlanLKAsync()
                                          End Function)
             Else
                 ' Clearing here stops a lookup from an earlier plan from outliving the removal

@@ -84,13 +84,10 @@ Public Partial Class TuitionApplicantViewModel
     End Property
 
     ''' <summary>
-    ''' Loads the lookup that all Booker_* values read from, keyed by Booker_BookerLKID. The id is
-    ''' read before the await, so the load uses the key current at call time.
+    ''' Loads the lookup that all Booker_* values read from, keyed by Booker.
     ''' </summary>
     Public Async Function EnsureBooker_BookerLKLoadedAsync() As Task
-        ' Nullable: a booker with no id passes Nothing on to LKLoadAsync.
-        Dim LookupKey As Guid? = Me.Booker_BookerLKID
-        Await Me.LKLoadAsync("Booker_BookerLK", LookupKey)
+        Await Me.GetBooker_BookerLKAsync()
     End Function
     ''' <summary>
     ''' Table, column and MaxLength describe the tblContact column behind this field. Keep them
@@ -976,13 +973,10 @@ Public Partial Class TuitionApplicantViewModel
 
     ''' <summary>
     ''' Same loading pattern as the booker. VenueContactID_ContactName reads from
-    ''' VenueContactID_ContactLK, keyed by VenueContactIDLKID.
+    ''' VenueContactID_ContactLK, keyed by VenueContactID.
     ''' </summary>
     Public Async Function EnsureVenueContactID_ContactLKLoadedAsync() As Task
-        ' Read before the await, so a later change to VenueContactIDLKID needs another call before
-        ' the venue values follow it.
-        Dim LookupKey As Guid? = Me.VenueContactIDLKID
-        Await Me.LKLoadAsync("VenueContactID_ContactLK", LookupKey)
+        Await Me.GetVenueContactID_ContactLKAsync()
     End Function
     ''' <summary>
     ''' Same column and MaxLength as Booker_ContactName, reached through the venue contact lookup

@@ -18,7 +18,7 @@ Partial Public Class TuitionApplicantViewModel
                 If m_Booker_BookerLK Is Nothing OrElse m_Booker_BookerLK.ID <> Booker Then
                     ' The returned task is not awaited. The getter goes on at once and returns
                     ' whatever is cached at that moment.
-                    Task.Run(Function() LoadBooker_BookerLKAsync())
+                    Task.Run(Function() GetBooker_BookerLKAsync())
                 End If
             Else
                 ' An empty Booker clears the cache on every read. All Booker_* values below

@@ -85,7 +85,7 @@ Partial Public Class TuitionApplicantViewModel
         Get
             ' In the designer, a placeholder is shown instead of touching lookup data.
             If Bootstrapper.IsDesignMode Then
-                Return VSDesignModeDisplayValue(NameOf(Bursary1))
+                Return "(DisplayName)"
             ElseIf Bursary1_BursaryLK Is Nothing Then
                 Return Nothing
             Else
@@ -178,7 +178,7 @@ Partial Public Class TuitionApplicantViewModel
     Public ReadOnly Property Bursary2_DisplayName As String
         Get
             If Bootstrapper.IsDesignMode Then
-                Return VSDesignModeDisplayValue(NameOf(Bursary2))
+                Return "(DisplayName)"
             ElseIf Bursary2_BursaryLK Is Nothing Then
                 Return Nothing
             Else
@@ -255,7 +255,7 @@ Partial Public Class TuitionApplicantViewModel
     Public ReadOnly Property VenueContactID_DisplayName As String
         Get
             If Bootstrapper.IsDesignMode Then
-                Return VSDesignModeDisplayValue(NameOf(VenueContactID))
+                Return "(DisplayName)"
             ElseIf VenueContactID_ContactLK Is Nothing Then
                 Return Nothing
             Else

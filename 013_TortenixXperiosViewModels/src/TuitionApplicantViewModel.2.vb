@@ -61,12 +61,12 @@ Partial Public Class TuitionApplicantViewModel
         Set(ByVal value As Nullable(Of System.Guid))
             If ItemModel IsNot Nothing Then
                 Dim old_value = ItemModel.Bursary1
-                ' Bursary1_Visible and Bursary1_Bursary1LK depend on Bursary1 and are
+                ' Bursary1_Visible and Bursary1_BursaryLK depend on Bursary1 and are
                 ' refreshed only when the stored value actually changed.
                 If ChangePropertyValue(ItemModel.Bursary1, value, NameOf(Bursary1)) Then
                     RaisePropertyChanged(NameOf(Bursary1))
                     RaisePropertyChanged(NameOf(Bursary1_Visible))
-                    RaisePropertyChanged(NameOf(Bursary1_Bursary1LK))
+                    RaisePropertyChanged(NameOf(Bursary1_BursaryLK))
                 End If
                 ItemModel.MarkAsModified()
                 If Attached Then ParentCollection.Modified = True
@@ -174,12 +174,12 @@ Partial Public Class TuitionApplicantViewModel
         Set(ByVal value As Nullable(Of System.Guid))
             If ItemModel IsNot Nothing Then
                 Dim old_value = ItemModel.Bursary2
-                ' Bursary2_Visible and Bursary2_Bursary2LK are refreshed with Bursary2, and
+                ' Bursary2_Visible and Bursary2_BursaryLK are refreshed with Bursary2, and
                 ' only when it changed.
                 If ChangePropertyValue(ItemModel.Bursary2, value, NameOf(Bursary2)) Then
                     RaisePropertyChanged(NameOf(Bursary2))
                     RaisePropertyChanged(NameOf(Bursary2_Visible))
-                    RaisePropertyChanged(NameOf(Bursary2_Bursary2LK))
+                    RaisePropertyChanged(NameOf(Bursary2_BursaryLK))
                 End If
                 ItemModel.MarkAsModified()
                 If Attached Then ParentCollection.Modified = True
@@ -665,12 +665,12 @@ Partial Public Class TuitionApplicantViewModel
         Set(ByVal value As Nullable(Of System.Guid))
             If ItemModel IsNot Nothing Then
                 Dim old_value = ItemModel.DiscountCodeID
-                ' DiscountCodeID_Visible and DiscountCodeID_DiscountCodeIDLK depend on
+                ' DiscountCodeID_Visible and DiscountCodeID_DiscountCodeLK depend on
                 ' DiscountCodeID and are refreshed only on a change.
                 If ChangePropertyValue(ItemModel.DiscountCodeID, value, NameOf(DiscountCodeID)) Then
                     RaisePropertyChanged(NameOf(DiscountCodeID))
                     RaisePropertyChanged(NameOf(DiscountCodeID_Visible))
-                    RaisePropertyChanged(NameOf(DiscountCodeID_DiscountCodeIDLK))
+                    RaisePropertyChanged(NameOf(DiscountCodeID_DiscountCodeLK))
                 End If
                 ItemModel.MarkAsModified()
                 If Attached Then ParentCollection.Modified = True

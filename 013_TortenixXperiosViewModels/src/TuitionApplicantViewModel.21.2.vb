@@ -45,7 +45,7 @@ Partial Public Class TuitionApplicantViewModel
                     ' load completes. Code that needs the current line should first await
                     ' EnsureTerm1InvoiceLineID_DLInvoiceLineLKLoadedAsync.
                     Task.Run(Async Function() As Task
-                                 Await m_Term1InvoiceLineID_DLInvoiceLineLK_LoadAsync()
+                                 Await GetTerm1InvoiceLineID_DLInvoiceLineLKAsync()
                              End Function)
                 End If
             Else

@@ -24,11 +24,7 @@ Partial Public Class TuitionApplicantViewModel
                 If m_HireID_HireLK Is Nothing OrElse m_HireID_HireLK.ID <> Me.HireID Then
                     ' Started on the thread pool and not awaited, so property reads stay quick and
                     ' loaded values only appear on a later read.
-                    Task.Run(Async Function() As Task
-                                 ' Initialise receives True when StatusType has no value or holds
-                                 ' anything other than Complete.
-                                 Await (m_HireID_HireLK.Initialise(Not m_HireID_HireLK.StatusType.HasValue OrElse m_HireID_HireLK.StatusType <> BV_StatusEnum.Complete))
-                             End Function)
+                    Task.Run(AddressOf GetHireID_HireLKAsync)
                 End If
             Else
                 m_HireID_HireLK = Nothing

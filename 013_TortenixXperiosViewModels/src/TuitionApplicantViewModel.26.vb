@@ -482,17 +482,17 @@ Partial Public Class TuitionApplicantViewModel
             ' When UserGetFormattedValue returns True, its value replaces the built-in captions
             ' for every frequency.
             If UserGetFormattedValue("ProspectusItem_Frequency", value) = False Then
-                ' The Byte is matched against the PriceType values. Any value matching none of the
+                ' The Byte is matched against the FrequencyEnum values. Any value matching none of the
                 ' three falls to Case Else and shows as an empty string.
                 Select Case Me.ProspectusItem_Frequency
-                    Case DataProxy.PriceType.None
+                    Case ProspectusItemModel.FrequencyEnum.None
                         ' These fallback captions are fixed English text. Unlike the labels, they
                         ' do not go through XperiosLanguage, so other wording comes only from a
                         ' user formatted value.
                         Return "None"
-                    Case DataProxy.PriceType.Daily
+                    Case ProspectusItemModel.FrequencyEnum.Daily
                         Return "Daily"
-                    Case DataProxy.PriceType.Termly
+                    Case ProspectusItemModel.FrequencyEnum.Termly
                         Return "Termly"
                     Case Else
                         Return ""

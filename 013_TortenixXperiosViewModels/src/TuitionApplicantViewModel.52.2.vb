@@ -22,7 +22,7 @@ Partial Public Class TuitionApplicantViewModel
             ' These properties return before the code below runs. They never set the parent
             ' Modified, never trigger CheckCalculationRequired and never reach the base
             ' PropertyModified.
-            Case NameOf(AdditionalInformationXML), NameOf(HireInformationXML), NameOf(InvoiceTransID)
+            Case NameOf(AdditionalInformationXML), NameOf(InvoiceTransID)
                 Return
             Case NameOf(TuitionApplicantModel.Activity)
                 ' Activity and venue changes rebuild the same text, for example "Piano at Main

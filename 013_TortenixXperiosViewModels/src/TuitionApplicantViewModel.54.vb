@@ -99,6 +99,55 @@ Partial Public Class TuitionApplicantViewModel
         Me.LookupPopulated("TransferedFrom_TuitionApplicantLK")
     End Function
 
+    Protected Overridable Async Function GetActivityPlan_ActivityPlanLKAsync() As Task
+        If (Not Me.m_ActivityPlan_ActivityPlanLK Is Nothing AndAlso Not (Me.m_ActivityPlan_ActivityPlanLK.ID <> Me.ActivityPlan).GetValueOrDefault()) Then Return
+
+        Dim oDataProxy As New ActivityPlanProxy(Me.UseMaster, False)
+        Dim oReply = Await oDataProxy.ActivityPlanLookupItemAsync(Me.ActivityPlan.Value)
+        If (Not oReply.Success) Then
+            Tortenix.Core.ViewModels.BaseViewModel.DisplayErrorMessage("Lookup ActivityPlan", oReply.ErrorContext, Nothing)
+            Return
+        End If
+
+        Me.m_ActivityPlan_ActivityPlanLK = New LKActivityPlanViewModel() With {.LKActivityPlanModel = oReply.Model}
+        Me.RaisePropertyChanged("ActivityPlan_ActivityPlanLK")
+        Me.RaisePropertyChanged("ActivityPlan_DisplayName")
+        Me.LookupPopulated("ActivityPlan_ActivityPlanLK")
+    End Function
+
+    Protected Overridable Async Function GetBooker_BookerLKAsync() As Task
+        If (Not Me.m_Booker_BookerLK Is Nothing AndAlso Not (Me.m_Booker_BookerLK.ID <> Me.Booker).GetValueOrDefault()) Then Return
+
+        Dim oDataProxy As New BookerProxy(Me.UseMaster, False)
+        Dim oReply = Await oDataProxy.BookerLookupItemAsync(Me.Booker.Value)
+        If (Not oReply.Success) Then
+            Tortenix.Core.ViewModels.BaseViewModel.DisplayErrorMessage("Lookup Booker", oReply.ErrorContext, Nothing)
+            Return
+        End If
+
+        Me.m_Booker_BookerLK = New LKBookerViewModel() With {.LKBookerModel = oReply.Model}
+        Me.RaisePropertyChanged("Booker_BookerLK")
+        Me.RaisePropertyChanged("Booker_DisplayName")
+        Me.LookupPopulated("Booker_BookerLK")
+    End Function
+
+    Protected Overridable Async Function GetVenueContactID_ContactLKAsync() As Task
+        ' VenueContactID is not nullable, so a cached contact is kept while its ID matches.
+        If (Not Me.m_VenueContactID_ContactLK Is Nothing AndAlso Me.m_VenueContactID_ContactLK.ID = Me.VenueContactID) Then Return
+
+        Dim oDataProxy As New ContactProxy(Me.UseMaster, False)
+        Dim oReply = Await oDataProxy.ContactLookupItemAsync(Me.VenueContactID)
+        If (Not oReply.Success) Then
+            Tortenix.Core.ViewModels.BaseViewModel.DisplayErrorMessage("Lookup Contact", oReply.ErrorContext, Nothing)
+            Return
+        End If
+
+        Me.m_VenueContactID_ContactLK = New LKContactViewModel() With {.LKContactModel = oReply.Model}
+        Me.RaisePropertyChanged("VenueContactID_ContactLK")
+        Me.RaisePropertyChanged("VenueContactID_DisplayName")
+        Me.LookupPopulated("VenueContactID_ContactLK")
+    End Function
+
 
     Friend Async Function ValidateAsync() As Task(Of ServerReplyContext)
 

@@ -198,7 +198,7 @@ Partial Public Class TuitionApplicantViewModel
         Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
           ' When visibility is not specified, list mode shows the field only for records that have
           ' a Subject. Other view modes always show it.
-          If ViewMode = Core.Enums.EnumViewMode.ListMode Then
+          If ViewMode = TortenixCoreEnums.ViewModeEnum.ListMode Then
             Return If(Subject Is Nothing, False, True)
           Else
             Return True

@@ -468,14 +468,7 @@ Partial Public Class TuitionApplicantViewModel
     ''' read.
     ''' </summary>
     Public Async Function EnsureActivityPlan_ActivityPlanLKLoadedAsync() As Task
-        ' The string arguments name the properties passed beside them and must be kept in step
-        ' with them by hand when renaming.
-        Await TortenixSingleRecordVMBase.EnsureLKVMRecordExistsAsync("ActivityPlan_ActivityPlanLK" _
-                                                 , ActivityPlan_ActivityPlanLK _
-                                                 , "ActivityPlan_ActivityPlanLK_ActivityPlan" _
-                                                 , ActivityPlan_ActivityPlanLK_ActivityPlan _
-                                                 , "ActivityPlan_ActivityPlanLK_ActivityPlan"
-                                                 )
+        Await Me.GetActivityPlan_ActivityPlanLKAsync()
 
     End Function
 

@@ -38,14 +38,14 @@ Partial Public Class TuitionApplicantViewModel
                 OrElse (m_AcademicYear_AcademicYearLK.ID <> AcademicYear) Then
 
                 If ParentCollection IsNot Nothing Then
-                    For Each lkViewModel In ParentCollection.AcademicYearLK
+                    For Each lkViewModel As LKAcademicYearViewModel In ParentCollection.AcademicYearLK
                         If lkViewModel.ID = AcademicYear Then
                             m_AcademicYear_AcademicYearLK = lkViewModel
                             Exit For
                         End If
                     Next
                 Else
-                    For Each lkViewModel In AcademicYearLK
+                    For Each lkViewModel As LKAcademicYearViewModel In AcademicYearLK
                         If lkViewModel.ID = AcademicYear Then
                             m_AcademicYear_AcademicYearLK = lkViewModel
                             Exit For
@@ -112,50 +112,8 @@ Partial Public Class TuitionApplicantViewModel
 
 
 
-    <VSEditor("tblAcademicYear", "OpenPupilProgression")>
-    Public ReadOnly Property AcademicYear_OpenPupilProgression As Boolean
-        Get
-            If Bootstrapper.IsDesignMode Then
-                Return False
-            End If
 
-            Return AcademicYear_AcademicYearLK?.OpenPupilProgression
-        End Get
-    End Property
 
-    Public ReadOnly Property AcademicYear_OpenPupilProgression_Label As String
-        Get
-            Dim sLabel = ""
-            If UserGetLabelDsc("AcademicYear_OpenPupilProgression", sLabel) = False Then
-                sLabel = XperiosLanguage.GetLanguageString("OpenPupilProgression", "Open Pupil Progression")
-            End If
-
-            Return sLabel
-        End Get
-    End Property
-
-    ''' <summary>
-    ''' Same rule as OpenSchedule: only the user setting can hide it.
-    ''' </summary>
-    Public ReadOnly Property AcademicYear_OpenPupilProgression_Visible As Boolean
-        Get
-            Dim retVal As Boolean
-            Select Case UserCodeCheckVisibility("AcademicYear_OpenPupilProgression")
-                Case TortenixCoreEnums.CheckVisibilityEnum.FalseOverRide
-                    retVal = False
-                Case TortenixCoreEnums.CheckVisibilityEnum.TrueOverride
-                    retVal = True
-                Case TortenixCoreEnums.CheckVisibilityEnum.UseSystemSettings
-                    Select Case ViewMode
-                        Case Else
-                            retVal = True
-                    End Select
-                Case Else
-                    retVal = False
-            End Select
-            Return retVal
-        End Get
-    End Property
 
     <VSEditor("tblAcademicYear", "Archive")>
     Public ReadOnly Property AcademicYear_Archive As Boolean
@@ -195,14 +153,14 @@ Partial Public Class TuitionApplicantViewModel
                 OrElse (m_Activity_ActivityLK.ID <> Activity) Then
 
                 If ParentCollection IsNot Nothing Then
-                    For Each lkViewModel In ParentCollection.ActivityLK
+                    For Each lkViewModel As LKActivityViewModel In ParentCollection.ActivityLK
                         If lkViewModel.ID = Activity Then
                             m_Activity_ActivityLK = lkViewModel
                             Exit For
                         End If
                     Next
                 Else
-                    For Each lkViewModel In ActivityLK
+                    For Each lkViewModel As LKActivityViewModel In ActivityLK
                         If lkViewModel.ID = Activity Then
                             m_Activity_ActivityLK = lkViewModel
                             Exit For

@@ -88,7 +88,7 @@ Partial Public Class TuitionApplicantViewModel
                 ' - If there are NO items in the List, then just display a warning to the user and return
                 ' - Also, the user should define at least one item in the list in order to be (Checked)
                 If AvailableInterestSourceLK.Count = 0 Then
-                    DisplayMessage("Select {0}".FormatString(Me.InterestSource_Label), LKBaseErr_NoListItemsWarningMessage("Interest Sources"))
+                    DisplayMessage("Select " & Me.InterestSource_Label, "No 'Interest Sources' found. Please close this form and define at least one 'Interest Source' in order to select this option")
                     ' With an empty list the setter leaves here, before any change notification or
                     ' PropertyModified call, so InterestSource stays Nothing and no modification
                     ' is recorded.
@@ -337,7 +337,7 @@ Partial Public Class TuitionApplicantViewModel
                     ' With no leave reasons available the user is warned and the setter exits
                     ' before any notification or PropertyModified call, so LeaveReason stays
                     ' Nothing.
-                    DisplayMessage("Select {0}".FormatString(Me.LeaveReason_Label), LKBaseErr_NoListItemsWarningMessage("Leave Reasons"))
+                    DisplayMessage("Select " & Me.LeaveReason_Label, "No 'Leave Reasons' found. Please close this form and define at least one 'Leave Reason' in order to select this option")
                     Exit Property
                 Else
                     ' Ticking defaults the selection to the first available leave reason.

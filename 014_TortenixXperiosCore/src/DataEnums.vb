@@ -81,6 +81,8 @@ Public Class DataEnums
         Removed = Deleted
         ' The sign-in's spelling of Unchanged.
         NoChange = Unchanged
+        ' The knowledge base's spelling of Unchanged: a pair reset after a successful save.
+        Persistent = Unchanged
         ' The non-working-time screens' spellings: a loaded row, one to insert or update, and an
         ' inactivated row dropped from the list after AcceptAllChanges.
         AllPropertiesLoaded = Unchanged
@@ -129,6 +131,9 @@ Public Class DataEnums
         ' The diary lists' spellings of Deleted: entries left in the list but not shown.
         DeletedInStore = Deleted
         X210_Deleted = Deleted
+        ' The exam session and teacher screens' spellings: a deleted row, a row not yet saved.
+        DeletedRecord = Deleted
+        NewRecord = Added
     End Enum
     ''' <summary>Determines what records are updated when a major data update is undertaken</summary>
     Public Enum SyncSplitModeEnum

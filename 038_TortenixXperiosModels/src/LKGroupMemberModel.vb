@@ -116,4 +116,25 @@ Public Class LKGroupMemberModel : Inherits LKPupilActivityModel : Implements Cor
             Return Me.GroupMemberID
         End Get
     End Property
+    ''' <summary>
+    ''' The membership's subsidy, remission, multi and sibling discount amounts, as GroupMemberModel holds them.
+    ''' </summary>
+    <Runtime.Serialization.DataMember>
+    Public Property Subsidy As Guid?
+    <Runtime.Serialization.DataMember>
+    Public Property RemissionAmt As Decimal
+    <Runtime.Serialization.DataMember>
+    Public Property SubsidyAmt As Decimal
+    <Runtime.Serialization.DataMember>
+    Public Property MultiDiscountType As String
+    <Runtime.Serialization.DataMember>
+    Public Property MultiDiscountValue As Single
+    <Runtime.Serialization.DataMember>
+    Public Property MultiDiscount As Decimal
+    <Runtime.Serialization.DataMember>
+    Public Property SiblingDiscountType As String
+    <Runtime.Serialization.DataMember>
+    Public Property SiblingDiscountValue As Single
+    <Runtime.Serialization.DataMember>
+    Public Property SiblingDiscount As Decimal
 End Class

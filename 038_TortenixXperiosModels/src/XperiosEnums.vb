@@ -32,6 +32,9 @@ Public Class XperiosEnums
 		Resource = 103
 		TuitionLesson = 104
 		TrainingSession = 105
+		' The contact card's names: a guardian's schedule is the debtor's; a user is given no schedule, with a number of its own.
+		Guardian = Debtor
+		User = 106
 	End Enum
 
 	Public Enum TransTypeEnum As Integer

@@ -58,6 +58,186 @@ Public Class ApplicationLineProxy
 
     End Function
 
+    Public Async Function GetApplicationLineModelListByExamCentreAsync(ByVal ExamCentre As Guid, ByVal ApplicationLineDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ApplicationLineModel))
+
+        ' Create parameter string
+        Dim Parameters As String = $"ExamCentre={ExamCentre}&ApplicationLineDependantsMask={ApplicationLineDependantsMask}"
+
+        ' Return model list from the server based on url, parameters and decryption 
+        Return Await GetModelListAsync(Of ApplicationLineModel)("ApplicationLine/GetApplicationLineModelListByExamCentre", Parameters).ConfigureAwait(False)
+
+    End Function
+
+    Public Async Function GetApplicationLineModelListByExamBoardGradeAsync(ByVal ExamBoardGrade As Guid, ByVal ApplicationLineDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ApplicationLineModel))
+
+        ' Create parameter string
+        Dim Parameters As String = $"ExamBoardGrade={ExamBoardGrade}&ApplicationLineDependantsMask={ApplicationLineDependantsMask}"
+
+        ' Return model list from the server based on url, parameters and decryption 
+        Return Await GetModelListAsync(Of ApplicationLineModel)("ApplicationLine/GetApplicationLineModelListByExamBoardGrade", Parameters).ConfigureAwait(False)
+
+    End Function
+
+    Public Async Function GetApplicationLineModelListByExamSessionTimeSlotAsync(ByVal ExamSessionTimeSlot As Guid, ByVal ApplicationLineDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ApplicationLineModel))
+
+        ' Create parameter string
+        Dim Parameters As String = $"ExamSessionTimeSlot={ExamSessionTimeSlot}&ApplicationLineDependantsMask={ApplicationLineDependantsMask}"
+
+        ' Return model list from the server based on url, parameters and decryption 
+        Return Await GetModelListAsync(Of ApplicationLineModel)("ApplicationLine/GetApplicationLineModelListByExamSessionTimeSlot", Parameters).ConfigureAwait(False)
+
+    End Function
+
+    Public Async Function GetApplicationLineModelListByGenderAsync(ByVal Gender As Guid, ByVal ApplicationLineDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ApplicationLineModel))
+
+        ' Create parameter string
+        Dim Parameters As String = $"Gender={Gender}&ApplicationLineDependantsMask={ApplicationLineDependantsMask}"
+
+        ' Return model list from the server based on url, parameters and decryption 
+        Return Await GetModelListAsync(Of ApplicationLineModel)("ApplicationLine/GetApplicationLineModelListByGender", Parameters).ConfigureAwait(False)
+
+    End Function
+
+    Public Async Function GetApplicationLineModelListByAdditionalInformationFormAsync(ByVal AdditionalInformationForm As Guid, ByVal ApplicationLineDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ApplicationLineModel))
+
+        ' Create parameter string
+        Dim Parameters As String = $"AdditionalInformationForm={AdditionalInformationForm}&ApplicationLineDependantsMask={ApplicationLineDependantsMask}"
+
+        ' Return model list from the server based on url, parameters and decryption 
+        Return Await GetModelListAsync(Of ApplicationLineModel)("ApplicationLine/GetApplicationLineModelListByAdditionalInformationForm", Parameters).ConfigureAwait(False)
+
+    End Function
+
+    Public Async Function GetApplicationLineModelListByHireInformationFormAsync(ByVal HireInformationForm As Guid, ByVal ApplicationLineDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ApplicationLineModel))
+
+        ' Create parameter string
+        Dim Parameters As String = $"HireInformationForm={HireInformationForm}&ApplicationLineDependantsMask={ApplicationLineDependantsMask}"
+
+        ' Return model list from the server based on url, parameters and decryption 
+        Return Await GetModelListAsync(Of ApplicationLineModel)("ApplicationLine/GetApplicationLineModelListByHireInformationForm", Parameters).ConfigureAwait(False)
+
+    End Function
+
+    Public Async Function GetApplicationLineModelListByMedicalInformationFormAsync(ByVal MedicalInformationForm As Guid, ByVal ApplicationLineDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ApplicationLineModel))
+
+        ' Create parameter string
+        Dim Parameters As String = $"MedicalInformationForm={MedicalInformationForm}&ApplicationLineDependantsMask={ApplicationLineDependantsMask}"
+
+        ' Return model list from the server based on url, parameters and decryption 
+        Return Await GetModelListAsync(Of ApplicationLineModel)("ApplicationLine/GetApplicationLineModelListByMedicalInformationForm", Parameters).ConfigureAwait(False)
+
+    End Function
+
+    Public Async Function GetApplicationLineModelListByPupilIDAsync(ByVal PupilID As Guid, ByVal ApplicationLineDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ApplicationLineModel))
+
+        ' Create parameter string
+        Dim Parameters As String = $"PupilID={PupilID}&ApplicationLineDependantsMask={ApplicationLineDependantsMask}"
+
+        ' Return model list from the server based on url, parameters and decryption 
+        Return Await GetModelListAsync(Of ApplicationLineModel)("ApplicationLine/GetApplicationLineModelListByPupilID", Parameters).ConfigureAwait(False)
+
+    End Function
+
+    Public Async Function GetApplicationLineModelListByResourceGroupAsync(ByVal ResourceGroup As Guid, ByVal ApplicationLineDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ApplicationLineModel))
+
+        ' Create parameter string
+        Dim Parameters As String = $"ResourceGroup={ResourceGroup}&ApplicationLineDependantsMask={ApplicationLineDependantsMask}"
+
+        ' Return model list from the server based on url, parameters and decryption 
+        Return Await GetModelListAsync(Of ApplicationLineModel)("ApplicationLine/GetApplicationLineModelListByResourceGroup", Parameters).ConfigureAwait(False)
+
+    End Function
+
+    Public Async Function GetApplicationLineModelListByServiceTypeAsync(ByVal ServiceType As Guid, ByVal ApplicationLineDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ApplicationLineModel))
+
+        ' Create parameter string
+        Dim Parameters As String = $"ServiceType={ServiceType}&ApplicationLineDependantsMask={ApplicationLineDependantsMask}"
+
+        ' Return model list from the server based on url, parameters and decryption 
+        Return Await GetModelListAsync(Of ApplicationLineModel)("ApplicationLine/GetApplicationLineModelListByServiceType", Parameters).ConfigureAwait(False)
+
+    End Function
+
+    Public Async Function GetApplicationLineModelListBySubjectAsync(ByVal Subject As Guid, ByVal ApplicationLineDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ApplicationLineModel))
+
+        ' Create parameter string
+        Dim Parameters As String = $"Subject={Subject}&ApplicationLineDependantsMask={ApplicationLineDependantsMask}"
+
+        ' Return model list from the server based on url, parameters and decryption 
+        Return Await GetModelListAsync(Of ApplicationLineModel)("ApplicationLine/GetApplicationLineModelListBySubject", Parameters).ConfigureAwait(False)
+
+    End Function
+
+    Public Async Function GetApplicationLineModelListByTransferedFromAsync(ByVal TransferedFrom As Guid, ByVal ApplicationLineDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ApplicationLineModel))
+
+        ' Create parameter string
+        Dim Parameters As String = $"TransferedFrom={TransferedFrom}&ApplicationLineDependantsMask={ApplicationLineDependantsMask}"
+
+        ' Return model list from the server based on url, parameters and decryption 
+        Return Await GetModelListAsync(Of ApplicationLineModel)("ApplicationLine/GetApplicationLineModelListByTransferedFrom", Parameters).ConfigureAwait(False)
+
+    End Function
+
+    Public Async Function GetApplicationLineModelListByVATCodeAsync(ByVal VATCode As Guid, ByVal ApplicationLineDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ApplicationLineModel))
+
+        ' Create parameter string
+        Dim Parameters As String = $"VATCode={VATCode}&ApplicationLineDependantsMask={ApplicationLineDependantsMask}"
+
+        ' Return model list from the server based on url, parameters and decryption 
+        Return Await GetModelListAsync(Of ApplicationLineModel)("ApplicationLine/GetApplicationLineModelListByVATCode", Parameters).ConfigureAwait(False)
+
+    End Function
+
+    Public Async Function GetApplicationLineModelListByActivityRateAsync(ByVal ActivityRate As Guid, ByVal ApplicationLineDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ApplicationLineModel))
+
+        ' Create parameter string
+        Dim Parameters As String = $"ActivityRate={ActivityRate}&ApplicationLineDependantsMask={ApplicationLineDependantsMask}"
+
+        ' Return model list from the server based on url, parameters and decryption 
+        Return Await GetModelListAsync(Of ApplicationLineModel)("ApplicationLine/GetApplicationLineModelListByActivityRate", Parameters).ConfigureAwait(False)
+
+    End Function
+
+    Public Async Function GetApplicationLineModelListByAuditionTimeSlotAsync(ByVal AuditionTimeSlot As Guid, ByVal ApplicationLineDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ApplicationLineModel))
+
+        ' Create parameter string
+        Dim Parameters As String = $"AuditionTimeSlot={AuditionTimeSlot}&ApplicationLineDependantsMask={ApplicationLineDependantsMask}"
+
+        ' Return model list from the server based on url, parameters and decryption 
+        Return Await GetModelListAsync(Of ApplicationLineModel)("ApplicationLine/GetApplicationLineModelListByAuditionTimeSlot", Parameters).ConfigureAwait(False)
+
+    End Function
+
+    Public Async Function GetApplicationLineModelListByBursary1Async(ByVal Bursary1 As Guid, ByVal ApplicationLineDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ApplicationLineModel))
+
+        ' Create parameter string
+        Dim Parameters As String = $"Bursary1={Bursary1}&ApplicationLineDependantsMask={ApplicationLineDependantsMask}"
+
+        ' Return model list from the server based on url, parameters and decryption 
+        Return Await GetModelListAsync(Of ApplicationLineModel)("ApplicationLine/GetApplicationLineModelListByBursary1", Parameters).ConfigureAwait(False)
+
+    End Function
+
+    Public Async Function GetApplicationLineModelListByBursary2Async(ByVal Bursary2 As Guid, ByVal ApplicationLineDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ApplicationLineModel))
+
+        ' Create parameter string
+        Dim Parameters As String = $"Bursary2={Bursary2}&ApplicationLineDependantsMask={ApplicationLineDependantsMask}"
+
+        ' Return model list from the server based on url, parameters and decryption 
+        Return Await GetModelListAsync(Of ApplicationLineModel)("ApplicationLine/GetApplicationLineModelListByBursary2", Parameters).ConfigureAwait(False)
+
+    End Function
+
+    Public Async Function GetApplicationLineModelListByContact1IDAsync(ByVal Contact1ID As Guid, ByVal ApplicationLineDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ApplicationLineModel))
+
+        ' Create parameter string
+        Dim Parameters As String = $"Contact1ID={Contact1ID}&ApplicationLineDependantsMask={ApplicationLineDependantsMask}"
+
+        ' Return model list from the server based on url, parameters and decryption 
+        Return Await GetModelListAsync(Of ApplicationLineModel)("ApplicationLine/GetApplicationLineModelListByContact1ID", Parameters).ConfigureAwait(False)
+
+    End Function
+
 
 #End Region
 

@@ -93,6 +93,11 @@ Partial Public Class DLAdjustmentProxy
     End Function
 
 
+    'DLAdjustment_GenerateCreditsFromMissingLessons
+    Public Async Function GenerateCreditsFromMissingLessonsAsync() As Task(Of ServerModelListReplyContext(Of DLAdjustment_GenerateCreditsFromMissingLessonsModel))
+        Return Await GetModelListAsync(Of DLAdjustment_GenerateCreditsFromMissingLessonsModel)("DLAdjustment/GenerateCreditsFromMissingLessons", "").ConfigureAwait(False)
+    End Function
+
     ''' <summary>
     ''' Fetches one adjustment from the server, passing TransID as a name=value parameter.
     ''' </summary>

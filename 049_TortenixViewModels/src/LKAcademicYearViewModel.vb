@@ -128,7 +128,7 @@ Public Class LKAcademicYearViewModelCollection
     ''' </summary>
     Public Function IsAcademicYearForDate(Value As Date) As Boolean
         Dim StartMonth As Integer = If(EnsembleViewModel.CurrentConfiguration Is Nothing, 1, CInt(EnsembleViewModel.CurrentConfiguration.StartAcademicYearMonth))
-        Return CoreFunctions.AcademicYearNo(Value, StartMonth) = AcademicYearNo
+        Return Tortenix.Core.CoreFunctions.AcademicYearNo(Value, StartMonth) = Me.AcademicYearNo
     End Function
 
 End Class

@@ -82,7 +82,7 @@ Public Class LKAuditionExamBoardViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ByVal ID As Guid)
-        Dim force = vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault.LookupChanged("")
+        vmLK.Where(Function(LK) LK.ID = ID).FirstOrDefault.LookupChanged("")
     End Sub
 
     Public Overrides Sub FilterChanged()

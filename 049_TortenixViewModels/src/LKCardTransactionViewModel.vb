@@ -660,7 +660,7 @@ End Property
     ''' success. On failure the previous model, or Nothing, stays in place and the server's reply is
     ''' handed back as a ServerReplyContext so the caller can read the error.
     ''' </summary>
-    Public Async Function GetItem(ID As Guid) As Task(Of Tortenix.Xperios.Core.ServerReplyContext) Implements ILKCardTransactionViewModel.GetItem
+    Public Async Function GetItem(ID As Guid) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
 
         Dim dp As New DataProxy.CardTransactionProxy
         Dim context As ServerLKModelReplyContext(Of LKCardTransactionModel)

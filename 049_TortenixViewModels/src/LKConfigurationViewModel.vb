@@ -2814,7 +2814,7 @@ Public Class LKConfigurationViewModel
     ''' <summary>
     ''' Item Lookup
     ''' </summary>
-    Public Async Function GetItem(ID As Guid) As System.Threading.Tasks.Task(Of Tortenix.Xperios.Core.ServerReplyContext) Implements ILKConfigurationViewModel.GetItem
+    Public Async Function GetItem(ID As Guid) As System.Threading.Tasks.Task(Of Tortenix.Xperios.Core.ServerReplyContext)
         ' Loads the configuration for the given ID and stores it as the backing model. A new
         ' proxy is created on every call, so no proxy state carries over between lookups.
         Dim cp As New DataProxy.ConfigurationProxy

@@ -824,7 +824,7 @@ Public Class LKContactActivityItemViewModel
       ' This reads the parent view model with no check for Nothing, so LKContactActivityViewModel
       ' must be assigned first.
       Return Me.LKContactActivityViewModel.ContactActivityType =
-                                    Enums.ContactActivityType.Email_To_Contact
+                                    ContactActivityTypeEnum.EmailSent
     End Get
   End Property
 

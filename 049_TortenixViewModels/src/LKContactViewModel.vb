@@ -1546,7 +1546,7 @@ Public Class LKContactViewModel
     End Function
 
     ' ------------------------------------------- Get Item --------------------------------------------
-    Public Async Function GetItem(ID As Guid) As Task(Of ServerReplyContext) Implements ILKContactViewModel.GetItem
+    Public Async Function GetItem(ID As Guid) As Task(Of ServerReplyContext)
         Dim myProxy As New ContactProxy()
         Dim xRpy = Await myProxy.ContactLookupItemAsync(ID, False)
         ' On failure LKContactModel keeps its previous value, and the proxy's reply is

@@ -189,8 +189,8 @@ Public Class LKDisabilityViewModel
     ''' The model is replaced only on success. On failure the current model is kept and the server's
     ''' failure is passed back; success returns a new, empty reply context rather than srcRV.
     ''' </summary>
-    <DebuggerStepThrough> Public Async Function GetItem(ID As Guid) As Task(Of ServerReplyContext) Implements ILKDisabilityViewModel.GetItem
-        Dim dp As New Tortenix.Xperios.DataProxy.DisabilityProxy
+    <DebuggerStepThrough> Public Async Function GetItem(ID As Guid) As Task(Of ServerReplyContext)
+        Dim dp As New Tortenix.DataProxy.DisabilityProxy
         Dim srcRV As ServerLKModelReplyContext(Of LKDisabilityModel) = Await dp.DisabilityLookupItemAsync(ID)
         If srcRV.Success = False Then
             Return srcRV.ToServerReplyContext

@@ -77,8 +77,8 @@ Public Class LKDisabilityViewModelCollection
 #Region "Methods"
 
     <DebuggerStepThrough> Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of ServerReplyContext)
-        Dim dp As New Tortenix.Xperios.DataProxy.DisabilityProxy(UseMaster)
-        Dim srcRV As ServerLKModelListReplyContext(Of LKDisabilityModel) = Await dp.DisabilityLookupAsync(Predicate)
+        Dim dp As New Tortenix.DataProxy.DisabilityProxy
+        Dim srcRV As ServerLKModelListReplyContext(Of LKDisabilityModel) = Await dp.DisabilityLookupAsync(Predicate, UseMaster)
         If srcRV.Success = False Then
             ' On failure the old items are replaced with an empty list. srcRV is still returned so
             ' the caller sees the failure.

@@ -528,7 +528,7 @@ Public Class LKIssueKnownViewModel
     ''' success. Every value property reads the model live, so all of them change together after a
     ''' successful load.
     ''' </summary>
-    Public Async Function GetItem(ID As System.Guid) As Task(Of ServerReplyContext) Implements ILKIssueKnownViewModel.GetItem
+    Public Async Function GetItem(ID As System.Guid) As Task(Of ServerReplyContext)
 
         Dim l_IssueKnownProxy As New IssueKnownProxy
         Dim l_ServerReplyContext As ServerLKModelReplyContext(Of LKIssueKnownModel) = Await l_IssueKnownProxy.IssueKnownLookupItemAsync(ID, False)

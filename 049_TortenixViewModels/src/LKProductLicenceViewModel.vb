@@ -177,7 +177,7 @@ Public Class LKProductLicenceViewModel
         End Get
     End Property
 
-    Public Async Function GetItem(ID As System.Guid) As Task(Of ServerReplyContext) Implements ILKBaseViewModel.GetItem
+    Public Async Function GetItem(ID As System.Guid) As Task(Of ServerReplyContext)
         '=== Override Method ===
         Dim oProxy As New ProductLicenceProxy()
         Dim repCtx As ServerLKModelReplyContext(Of LKProductLicenceModel) = Await oProxy.ProductLicenceLookupItemAsync(ID, False)

@@ -147,7 +147,7 @@ Public Class LKProductViewModel
         End Get
     End Property
 
-    Public Async Function GetItem(ID As System.Guid) As Task(Of ServerReplyContext) Implements ILKBaseViewModel.GetItem
+    Public Async Function GetItem(ID As System.Guid) As Task(Of ServerReplyContext)
         '=== Override Method ===
         Dim oProxy As New ProductProxy()
         Dim repCtx As ServerLKModelReplyContext(Of LKProductModel) = Await oProxy.ProductLookupItemAsync(ID, False)

@@ -283,7 +283,7 @@ Public Class LKPupilSchoolViewModel
     ''' Loads the record by ID and replaces the model only on success. A failed call leaves any
     ''' previously loaded model in place.
     ''' </summary>
-    Async Function GetItem(ID As Guid) As Task(Of ServerReplyContext) Implements ILKPupilSchoolViewModel.GetItem
+    Async Function GetItem(ID As Guid) As Task(Of ServerReplyContext)
         Dim _PupilSchoolProxy As PupilSchoolProxy = New PupilSchoolProxy
         Dim GetItemReply As ServerLKModelReplyContext(Of LKPupilSchoolModel) = Await _PupilSchoolProxy.PupilSchoolLookupItemAsync(ID, False)
 

@@ -1456,7 +1456,7 @@ Public Class LKSchoolViewModel
     ''' Loads one school record by ID and creates a new proxy for each call. The second argument to
     ''' the lookup is always False here.
     ''' </summary>
-    Public Async Function GetItem(ID As Guid) As Task(Of ServerReplyContext) Implements ILKSchoolViewModel.GetItem
+    Public Async Function GetItem(ID As Guid) As Task(Of ServerReplyContext)
         Dim DP As DataProxy.SchoolProxy = New Tortenix.DataProxy.SchoolProxy
         Dim ModRet As ServerLKModelReplyContext(Of LKSchoolModel) = Await DP.SchoolLookupItemAsync(ID, False)
 

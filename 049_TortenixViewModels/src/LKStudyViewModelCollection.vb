@@ -134,6 +134,42 @@ Public Class LKStudyViewModelCollection
         Return oReply
     End Function
 
+    ''' <summary>
+    ''' The open studies a pupil can be moved to: the unarchived studies other than the one left
+    ''' and those the pupil is already a member of.
+    ''' </summary>
+    Public Async Function LoadAvailableTransferToStudies(FromStudy As Guid, PupilID As Guid) As Task(Of ServerReplyContext)
+        Dim Reply = Await LoadLookupItemsAsync("Archive=0", False)
+        If Not Reply.Success Then Return Reply
+        Dim MemberReply = Await New StudyMemberProxy().GetStudyMemberByPupilIDAsync(PupilID)
+        If Not MemberReply.Success Then Return MemberReply
+        Dim Excluded As List(Of Guid) = MemberReply.ModelList.Select(Function(m) m.Study.GetValueOrDefault).ToList
+        Excluded.Add(FromStudy)
+        Return RemoveStudies(Excluded, Reply)
+    End Function
+
+    ''' <summary>
+    ''' The open studies a member can progress to: the unarchived studies other than the
+    ''' member's own and those the member has already progressed to.
+    ''' </summary>
+    Public Async Function LoadMemberAvailableTransferToStudies(FromStudy As Guid, StudyMember As Guid) As Task(Of ServerReplyContext)
+        Dim Reply = Await LoadLookupItemsAsync("Archive=0", False)
+        If Not Reply.Success Then Return Reply
+        Dim ProgressedReply = Await New StudyMemberProxy().StudyMemberLookupByPreviousStudyMemberAsync(StudyMember, False)
+        If Not ProgressedReply.Success Then Return ProgressedReply
+        Dim Excluded As List(Of Guid) = ProgressedReply.ModelList.Select(Function(m) m.Study).ToList
+        Excluded.Add(FromStudy)
+        Return RemoveStudies(Excluded, Reply)
+    End Function
+
+    Private Function RemoveStudies(Excluded As List(Of Guid), Reply As ServerReplyContext) As ServerReplyContext
+        For Each LK In Me.vmLK.Where(Function(x) Excluded.Contains(x.ID)).ToList
+            Me.vmLK.Remove(LK)
+        Next
+        Me.RaisePropertyChanged("vmFilteredLK")
+        Return Reply
+    End Function
+
 #End Region
 
 End Class

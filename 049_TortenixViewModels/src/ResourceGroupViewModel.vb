@@ -2041,7 +2041,7 @@ Public Class ResourceGroupViewModel
         Dim result As ServerReplyContext = Me.OKToSave
         If (result.Success) Then
 
-            StartScreenUpdate("Updating " & DisplayName, ScreenUpdateRecordTypeEnum.General)
+            StartScreenUpdate("Updating " & DisplayName, 0)
 
             result = Await Me.BeforeUpdateUserCode()
             If (result.Success) Then

@@ -153,7 +153,7 @@ Partial Public Class ResourceViewModel
                                 LKResourceViewModelCollection.vmLK.Add(New LKResourceViewModel With {.LKResourceModel = LKResourceModel})
                             End If
                         Else
-                            Dim vmlk = LKResourceViewModelCollection.vmLK.Where(Function(x) x.ResourceID = Me.ResourceID).FirstOrDefault
+                            Dim vmlk = LKResourceViewModelCollection.vmLK.Where(Function(x) x.ID = Me.ResourceID).FirstOrDefault
                             If vmlk IsNot Nothing Then
                                 vmlk.LKResourceModel = LKResourceModel
                             End If
@@ -170,7 +170,7 @@ Partial Public Class ResourceViewModel
 
 
                     ' The list entry is removed before the sync copy is deleted.
-                    vmlk = LKResourceViewModelCollection.vmLK.Where(Function(x) x.ResourceID = Me.ResourceID).FirstOrDefault
+                    vmlk = LKResourceViewModelCollection.vmLK.Where(Function(x) x.ID = Me.ResourceID).FirstOrDefault
                     Dim lkm As LKResourceModel = vmlk.LKResourceModel
                     LKResourceViewModelCollection.vmLK.Remove(vmlk)
                 End If

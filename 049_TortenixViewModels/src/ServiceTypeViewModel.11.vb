@@ -18,9 +18,9 @@ Partial Public Class ServiceTypeViewModel
 
         Select Case PropertyName
             Case "BookingType", "DaysEvaluationOffersOpen", "DaysWaitingListInvitesOpen", "InviteOpenPeriodText"
-                ' These fields apply only to the Delegate category; when no category is set they
+                ' These fields apply only to the Events (delegate) category; when no category is set they
                 ' stay hidden.
-                If (Me.ServiceTypeCategory.HasValue AndAlso Me.ServiceTypeCategory = Tortenix.Models.TortenixModelEnums.ServiceTypeCategoryEnum.Delegate) Then
+                If (Me.ServiceTypeCategory.HasValue AndAlso Me.ServiceTypeCategory = ServiceTypeCategoryEnum.Events) Then
                     Return TortenixCoreEnums.CheckVisibilityEnum.Visible
                 Else
                     Return TortenixCoreEnums.CheckVisibilityEnum.Hide
@@ -36,19 +36,19 @@ Partial Public Class ServiceTypeViewModel
                 End If
 
 
-            ' Delegate types are shown only for the Seconds booking type.
+            ' Delegate types are shown only for the Groups booking type.
             Case "DelegateType1", "DelegateType2", "DelegateType3", "DelegateType4"
-                If Me.BookingType = TortenixModelEnums.BookingTypeEnum.Seconds Then
+                If Me.BookingType = BookingTypeEnum.Groups Then
                     Return TortenixCoreEnums.CheckVisibilityEnum.Default
                 Else
                     Return TortenixCoreEnums.CheckVisibilityEnum.Hide
                 End If
 
-            ' The pupil and contact request options are shown only for the Evaluations booking
+            ' The pupil and contact request options are shown only for the Individual booking
             ' type.
             Case "RequestMedicalNotes", "RequestSpecialAccess", "RequestPupilConsents", "RequestShareInfo", "RequestEthnicity", "RequestFSM", "RequestLAC",
                 "RequestSEN", "RequestPupilSchool", "RequestHasBeenInCare", "RequestIsCarer", "RequestInterest", "RequestNationality", "OfferBursary", "Require2ndContact"
-                If Me.BookingType = TortenixModelEnums.BookingTypeEnum.Evaluations Then
+                If Me.BookingType = BookingTypeEnum.Individual Then
                     Return TortenixCoreEnums.CheckVisibilityEnum.Default
                 Else
                     Return TortenixCoreEnums.CheckVisibilityEnum.Hide
@@ -96,7 +96,7 @@ Partial Public Class ServiceTypeViewModel
     Public Overrides Function SetDefaults() As Boolean
 
         Me.ServiceTypeDsc = ""
-        Me.ServiceTypeCategory = Tortenix.Models.TortenixModelEnums.ServiceTypeCategoryEnum.Standard
+        Me.ServiceTypeCategory = ServiceTypeCategoryEnum.Tuition
         ' The department defaults to the first lookup entry and is left unset when the lookup is
         ' empty.
         If Me.AvailableDepartmentLK.Count > 0 Then

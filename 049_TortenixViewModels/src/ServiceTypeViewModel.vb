@@ -7,18 +7,15 @@ Partial Public Class ServiceTypeViewModel
     Inherits RecordCardBaseViewModel(Of ServiceTypeModel)
 
 #Region "View Models"
-    Private Property _vmLK As ObservableCollection(Of ILKServiceTypeViewModel)
 
 #End Region
 
 #Region "Ensemble View Models"
 #Region "Department Subscription"
-    Private Property _DepartmentLK As List(Of LKDepartmentViewModel)
 
     Private m_Department_DepartmentLK As LKDepartmentViewModel
 #End Region
 #Region "EmailTemplate Subscription"
-    Private Property _EmailTemplateLK As List(Of LKEmailTemplateViewModel)
 
 #Region "EmailTemplate::Email_Template_Application_Success"
     Private m_EmailTemplateApplicationSuccess_EmailTemplateLK As LKEmailTemplateViewModel
@@ -52,7 +49,6 @@ Partial Public Class ServiceTypeViewModel
 #End Region
 #End Region
 #Region "User Subscription"
-    Private Property _UserLK As List(Of LKUserViewModel)
 
 #Region "User::Manager"
     Private m_Manager_UserLK As LKUserViewModel

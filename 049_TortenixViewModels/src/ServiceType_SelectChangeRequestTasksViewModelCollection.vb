@@ -7,14 +7,14 @@ Public Class ServiceType_SelectChangeRequestTasksViewModelCollection
   Public Sub New()
     MyBase.New()
   End Sub
-  Public Overloads Sub New(ByVal ParentContainerViewModel As Core.ViewModels.IContainerViewModel)
+  Public Sub New(ByVal ParentContainerViewModel As Core.ViewModels.IContainerViewModel)
 
     Me.ParentRecordCardViewModel = Nothing
     ParentViewModel = Nothing
     IsDependancyViewModel = False
     Me.ParentContainerViewModel = ParentContainerViewModel
   End Sub
-  Public Overloads Sub New(ByVal ParentRecordCardViewModel As IRecordCardBaseViewModel, ByVal ParentContainerViewModel As Core.ViewModels.IContainerViewModel, Optional ByVal ParentViewModel As ICommonViewModel = Nothing)
+  Public Sub New(ByVal ParentRecordCardViewModel As IRecordCardBaseViewModel, ByVal ParentContainerViewModel As Core.ViewModels.IContainerViewModel, Optional ByVal ParentViewModel As ICommonViewModel = Nothing)
     Me.ParentRecordCardViewModel = ParentRecordCardViewModel
     ' Without a separate parent, the record card serves as the parent view model.
     If ParentViewModel Is Nothing Then

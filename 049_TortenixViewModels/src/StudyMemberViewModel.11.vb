@@ -403,7 +403,7 @@ Partial Public Class StudyMemberViewModel
   Private Async Function GetInvoiceTransID_DLInvoiceLKAsync() As Task
     Dim ID As Guid? = InvoiceTransID
     If ID Is Nothing Then Exit Function
-    Dim reply As ServerLKModelReplyContext(Of LKDLInvoiceModel) = Await New DLInvoiceProxy().DLInvoiceLookupItemAsync(ID.Value, False)
+    Dim reply As ServerLKModelReplyContext(Of LKDLInvoiceModel) = Await New Tortenix.DataProxy.DLInvoiceProxy().DLInvoiceLookupItemAsync(ID.Value, False)
     If reply.Success Then
       m_InvoiceTransID_DLInvoiceLK = New LKDLInvoiceViewModel With {.LKDLInvoiceModel = reply.Model}
       RaisePropertyChanged("InvoiceTransID_DLInvoiceLK")

@@ -330,8 +330,8 @@ Partial Public Class StudyMemberViewModelCollection
 
     Dim NewStudyMemberModel As StudyMemberModel
 
-    ' The new membership points back to the old one through PreviousStudyMember. It starts in
-    ' Enrolment with no application reference and takes its VAT code from the target study, with
+    ' The new membership points back to the old one through PreviousStudyMember. It starts as
+    ' Evaluating (as an audition applicant's transfer does) with no application reference and takes its VAT code from the target study, with
     ' the rate set to 0.
     NewStudyMemberModel = New StudyMemberModel With
     {
@@ -339,7 +339,7 @@ Partial Public Class StudyMemberViewModelCollection
       .PupilID = OrgStudyMemberViewModel.PupilID,
       .Debtor = OrgStudyMemberViewModel.Debtor,
       .ApplicationRef = "",
-      .Status = StatusReasonEnum.Enrolment.AsDBValue,
+      .Status = StudyMemberModel.StatusEnum.Evaluating,
       .PreviousStudyMember = OrgStudyMemberViewModel.StudyMember,
       .VATCode = LKStudyViewModel.VATCode,
       .VATRate = 0
@@ -352,6 +352,17 @@ Partial Public Class StudyMemberViewModelCollection
     End If
     Dim NewStudyMemberViewModel As StudyMemberViewModel = TransferStudyMemberViewModelCollection.Add(NewStudyMemberModel)
   End Sub
+  ''' <summary>
+  ''' The study whose members this list shows when it sits on a study's record card; Guid.Empty
+  ''' on a pupil's card, where every membership qualifies.
+  ''' </summary>
+  Private ReadOnly Property Study As Guid
+    Get
+      Dim StudyCard As StudyViewModel = TryCast(ParentRecordCardViewModel, StudyViewModel)
+      Return If(StudyCard Is Nothing, Guid.Empty, StudyCard.Study)
+    End Get
+  End Property
+
   Public Sub LoadAvailableTransferStudies()
     ' The transfer list is rebuilt only when none exists yet or the view mode differs from the
     ' one it was loaded for. Switching between TransferToStudy and ProgressStudy therefore
@@ -373,9 +384,9 @@ Partial Public Class StudyMemberViewModelCollection
         If PupilActivityViewMode = IPupilActivityCollectionViewModel.PupilActivityViewModeEnum.TransferToStudy Then
           ' The load is started in the background and not awaited here. Callers must not assume
           ' the list is filled when this method returns.
-          Dim AvailTask As Task(Of ServerReplyContext) = Task.Run(Function() LKStudyViewModelCollection.LoadAvailableTransferToStudies(OrgStudyMemberViewModel.Fund, OrgStudyMemberViewModel.Pupil))
+          Dim AvailTask As Task(Of ServerReplyContext) = Task.Run(Function() LKStudyViewModelCollection.LoadAvailableTransferToStudies(OrgStudyMemberViewModel.Study, OrgStudyMemberViewModel.PupilID))
         Else
-          Dim AvailTask As Task(Of ServerReplyContext) = Task.Run(Function() LKStudyViewModelCollection.LoadMemberAvailableTransferToStudies(OrgStudyMemberViewModel.Fund, OrgStudyMemberViewModel.StudyMember))
+          Dim AvailTask As Task(Of ServerReplyContext) = Task.Run(Function() LKStudyViewModelCollection.LoadMemberAvailableTransferToStudies(OrgStudyMemberViewModel.Study, OrgStudyMemberViewModel.StudyMember))
         End If
 
         ' The mode is recorded as soon as the load starts, so another call in the same mode does

@@ -46,7 +46,7 @@ Partial Public Class StudyPaymentViewModel
 
 #Region "Database Interaction Methods"
 
-	Public Overrides Async Function GetItem(ID As Guid, Optional IncludeDependantsMask As Integer = ModelDependancyMask.NoDependants) As Task(Of ServerReplyContext)
+	Public Overrides Async Function GetItem(ID As Guid, Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
 		Dim reply As ServerReplyContext
 		' Set before delegating because the other overload loads by Me.ID.
 		Me.ID = ID
@@ -54,7 +54,7 @@ Partial Public Class StudyPaymentViewModel
 		Return reply
 	End Function
 
-	Public Overrides Async Function GetItem(Optional IncludeDependantsMask As Integer = ModelDependancyMask.NoDependants) As Task(Of ServerReplyContext)
+	Public Overrides Async Function GetItem(Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
 		Dim DP As StudyPaymentProxy
 		Dim reply As ServerModelReplyContext(Of StudyPaymentModel)
 

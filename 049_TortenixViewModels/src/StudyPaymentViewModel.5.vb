@@ -941,23 +941,7 @@ Partial Public Class StudyPaymentViewModel
                 ' awaited, so this getter returns the cached instance straight away, which may be
                 ' Nothing or the previous member. The fetched instance replaces it later.
                 If m_StudyMember_StudyMemberLK Is Nothing OrElse m_StudyMember_StudyMemberLK.ID <> StudyMember Then
-#Disable Warning BC42358 ' Because this call is not awaited, execution of the current method continues before the call is completed
-                    Task.Run(
-                        Async Function()
-                            ' Detach from the outgoing instance before replacing it, so
-                            ' StudyMember_StudyMemberLKChanged only fires for the member currently
-                            ' held.
-                            If m_StudyMember_StudyMemberLK IsNot Nothing Then
-                                RemoveHandler m_StudyMember_StudyMemberLK.PropertyChanged, AddressOf StudyMember_StudyMemberLKChanged
-                            End If
-                            m_StudyMember_StudyMemberLK = Await ParentRecordCardViewModel.GetStudyMember_StudyMemberLK(Me)
-                            ' Subscribing to the new instance lets its property changes reach
-                            ' StudyMember_StudyMemberLKChanged once the background fetch has
-                            ' completed.
-                            AddHandler m_StudyMember_StudyMemberLK.PropertyChanged, AddressOf StudyMember_StudyMemberLKChanged
-                        End Function)
-#Enable Warning BC42358 ' Because this call is not awaited, execution of the current method continues before the call is completed
-
+                    Task.Run(Function() EnsureStudyMember_StudyMemberLKLoaded())
                 End If
 
             End If

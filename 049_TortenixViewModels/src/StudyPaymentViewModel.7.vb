@@ -626,12 +626,7 @@ Partial Public Class StudyPaymentViewModel
         ' The ID comparison keeps the cache in step: once CardTransaction changes, the next read
         ' starts a fresh lookup. Every read made while the mismatch lasts starts another lookup.
         If Me.m_CardTransaction_CardTransactionLK Is Nothing OrElse Me.m_CardTransaction_CardTransactionLK.ID <> Me.CardTransaction Then
-          Task.Run(Async Function()
-                     ' The fetch passes the current user's privilege level, so what comes back
-                     ' depends on who is signed in. The result is written straight to the field,
-                     ' and nothing here raises a change notification for it.
-                     Me.m_CardTransaction_CardTransactionLK = Await LKCardTransactionDataProxy.GetItemAsync(Me.CardTransaction, Me.CurrentUser.PrivilegeLevel)
-                   End Function)
+          Task.Run(Function() EnsureCardTransaction_CardTransactionLKLoaded())
         End If
       End If
       ' When CardTransaction has no value, the cached item is returned as it is. Clearing

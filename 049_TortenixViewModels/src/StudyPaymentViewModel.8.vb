@@ -533,19 +533,7 @@ Partial Public Class StudyPaymentViewModel
                 ' matches CardSchedule. Changing the key therefore swaps the schedule on the next
                 ' read, not at once.
                 If m_CardSchedule_CardScheduleLK Is Nothing OrElse m_CardSchedule_CardScheduleLK.ID <> CardSchedule Then
-                    ' Read entity from database
-                    Dim tsk = Task.Run(Async Function()
-                                           ' This runs on a thread-pool thread, so the field is
-                                           ' written and the notification below is raised from
-                                           ' that thread, not the caller's.
-                                           Dim oEntity As LKCardSchedule = Await LKCardScheduleProxy.GetByIDAsync(CardSchedule)
-                                           ' The field is set before the change is raised, so a
-                                           ' listener that re-reads the property gets the loaded
-                                           ' schedule and starts no new load.
-                                           m_CardSchedule_CardScheduleLK = DirectCast(Await GetViewModel(ViewModelCode, oEntity), LKCardScheduleViewModel)
-                                           ' Raise property changed
-                                           OnPropertyChanged("CardSchedule_CardScheduleLK")
-                                       End Function)
+                    Task.Run(Function() EnsureCardSchedule_CardScheduleLKLoaded())
                 End If
             End If
             ' Until the load finishes this returns Nothing, or the schedule for a previous key.

@@ -250,21 +250,7 @@ Partial Public Class StudyPaymentViewModel
         ' The load runs on a background task and the getter does not wait for it. A caller can
         ' still get Nothing, or the previously loaded invoice, until the fetch for the new
         ' InvoiceTransID completes.
-        Task.Run(Async Function()
-                   If InvoiceTransID_DLInvoiceLK Is Nothing Then
-                     m_InvoiceTransID_DLInvoiceLK = New LKDLInvoiceViewModel
-                   End If
-
-                   ' The fetch reads InvoiceTransID at the time it runs, so a value changed
-                   ' after the task was started is the one loaded.
-                   Await m_InvoiceTransID_DLInvoiceLK.Fetch(InvoiceTransID)
-
-                   ' Attach only when not already attached, so repeated reloads for new IDs
-                   ' reuse one attachment to this item.
-                   If m_InvoiceTransID_DLInvoiceLK.Attached = False Then m_InvoiceTransID_DLInvoiceLK.Attach(Me)
-
-
-                 End Function)
+        Task.Run(Function() EnsureInvoiceTransID_DLInvoiceLKLoaded())
       End If
       ' Returns the cached value as it stands when the call is made, not the result of the load
       ' just started.

@@ -55,7 +55,7 @@ Partial Public Class StudyViewModel
             ' list changes the default.
             ServiceType = AvailableServiceTypeLK.Where(Function(x As LKServiceTypeViewModel) x.ServiceTypeCategory = 9).FirstOrDefault.ID
             Task.Run(Async Function()
-                         StudyMemberViewModelCollection.SetModified(False)
+                         StudyMemberViewModelCollection.Modified = False
                      End Function)
             Return True
         End If

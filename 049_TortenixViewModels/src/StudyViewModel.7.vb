@@ -148,7 +148,7 @@ Partial Public Class StudyViewModel
                                 LKStudyViewModelCollection.vmLK.Add(New LKStudyViewModel With {.LKStudyModel = LKStudyModel})
                             End If
                         Else
-                            Dim LKViewModel = LKStudyViewModelCollection.vmLK.Where(Function(filterItem) filterItem.Study = Study).FirstOrDefault
+                            Dim LKViewModel = LKStudyViewModelCollection.vmLK.Where(Function(filterItem) filterItem.ID = Study).FirstOrDefault
                             If Not (LKViewModel Is Nothing) Then LKViewModel.LKStudyModel = LKStudyModel
 
                         End If
@@ -158,7 +158,7 @@ Partial Public Class StudyViewModel
         ElseIf ItemModel.WasDeleted Then
             Dim LKStudyViewModel As LKStudyViewModel = Nothing
             If Not (LKStudyViewModelCollection Is Nothing) Then
-                LKStudyViewModel = LKStudyViewModelCollection.vmLK.Where(Function(filterItem) filterItem.Study = Study).FirstOrDefault
+                LKStudyViewModel = LKStudyViewModelCollection.vmLK.Where(Function(filterItem) filterItem.ID = Study).FirstOrDefault
                 ' The lookup entry is found by matching Study, then removed from the list.
                 Dim LKStudyModel = LKStudyViewModel.LKStudyModel
                 LKStudyViewModelCollection.vmLK.Remove(LKStudyViewModel)

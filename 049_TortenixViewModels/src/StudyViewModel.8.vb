@@ -100,6 +100,53 @@ Partial Public Class StudyViewModel
         Return objEd8EventParam
     End Function
 
+    ''' <summary>
+    ''' Once the study is saved the member list is loaded again, so each student shows the
+    ''' state the save left it in; with no member list open there is nothing to reload.
+    ''' </summary>
+    Private Async Function AfterStudyUpdatedLoadStudentAsync() As Task(Of ServerReplyContext)
+        If StudyMemberViewModelCollection Is Nothing Then Return New ServerReplyContext
+        Return Await LoadStudyMembers()
+    End Function
+
+#End Region
+
+#Region "List Lookups"
+
+    Public Enum vmStudyListLookupEnum
+        LeaveReason
+        DiscountCode
+    End Enum
+
+    ''' <summary>
+    ''' Loads the list named by ListLookup once, as CentreViewModel.LoadListLookups does; a failed
+    ''' load leaves it Nothing so the next call tries again.
+    ''' </summary>
+    Public Async Function LoadListLookups(ListLookup As vmStudyListLookupEnum) As Task
+        Select Case ListLookup
+            Case vmStudyListLookupEnum.LeaveReason
+                If Me.LeaveReasonLK Is Nothing Then
+                    Dim reply = Await New LeaveReasonProxy().LeaveReasonLookupAsync("", False)
+                    If Not reply.Success Then
+                        DisplayErrorMessage("Error Loading LeaveReason Lookup", reply.ErrorContext.ToString)
+                    Else
+                        Me.LeaveReasonLK = reply.ModelList.Select(Function(m) New LKLeaveReasonViewModel With {.LKLeaveReasonModel = m}).ToList
+                        RaisePropertyChanged("AvailableLeaveReasonLK")
+                    End If
+                End If
+            Case vmStudyListLookupEnum.DiscountCode
+                If Me.DiscountCodeLK Is Nothing Then
+                    Dim reply = Await New DiscountCodeProxy().DiscountCodeLookupAsync("", False)
+                    If Not reply.Success Then
+                        DisplayErrorMessage("Error Loading DiscountCode Lookup", reply.ErrorContext.ToString)
+                    Else
+                        Me.DiscountCodeLK = reply.ModelList.Select(Function(m) New LKDiscountCodeViewModel With {.LKDiscountCodeModel = m}).ToList
+                        RaisePropertyChanged("AvailableDiscountCodeLK")
+                    End If
+                End If
+        End Select
+    End Function
+
 #End Region
 
 #End Region

@@ -165,7 +165,7 @@ Partial Public Class TeacherContractYearViewModel
             End If
             RaisePropertyChanged("AvailableTeacherContractLK")
             RaisePropertyChanged("TeacherContract_DisplayName")
-            RaisePropertyChanged(NameOf(TeacherContract_DisplayName))
+            RaisePropertyChanged("TeacherContract_DisplayName")
             '--- AcademicYearLK
             AcademicYearProxy = New AcademicYearProxy
             Dim AcademicYearModelListReplyContext As ServerLKModelListReplyContext(Of LKAcademicYearModel) =

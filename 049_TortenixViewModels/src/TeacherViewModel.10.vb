@@ -152,7 +152,7 @@ Partial Public Class TeacherViewModel
                 Me.TeacherLK = New List(Of LKTeacherViewModel)
             End If
             RaisePropertyChanged(NameOf(AvailableTeacherLK))
-            RaisePropertyChanged(NameOf(Teacher_DisplayName))
+            RaisePropertyChanged("Teacher_DisplayName")
             ' The line manager is picked from the teacher lookup, so its display name is
             ' refreshed once TeacherLK is set.
             RaisePropertyChanged(NameOf(LineManager_DisplayName))
@@ -172,7 +172,7 @@ Partial Public Class TeacherViewModel
                 Me.LocalAuthorityLK = New List(Of LKLocalAuthorityViewModel)
             End If
             RaisePropertyChanged(NameOf(AvailableLocalAuthorityLK))
-            RaisePropertyChanged(NameOf(LocalAuthority_DisplayName))
+            RaisePropertyChanged("LocalAuthority_DisplayName")
             ' BOPALocalAuthority is resolved against the same local authority list, so its
             ' display name is refreshed here too.
             RaisePropertyChanged(NameOf(BOPALocalAuthority_DisplayName))

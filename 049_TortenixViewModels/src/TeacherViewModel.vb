@@ -403,11 +403,11 @@ Partial Public Class TeacherViewModel
                 ' A Nothing basis, or any value other than the three members listed, falls
                 ' through to Case Else and shows as an empty string.
                 Select Case Me.ContractBasis
-                    Case ContractBasisEnum.Claims
+                    Case TeacherModel.ContractBasisEnum.Claims
                         snap_result = "Claims"
-                    Case ContractBasisEnum.Contract
+                    Case TeacherModel.ContractBasisEnum.Contract
                         snap_result = "Contract"
-                    Case ContractBasisEnum.SubContract
+                    Case TeacherModel.ContractBasisEnum.SubContract
                         snap_result = "Sub Contract"
                     Case Else
                         snap_result = ""

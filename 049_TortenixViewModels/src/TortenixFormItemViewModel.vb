@@ -756,8 +756,8 @@ Public Class TortenixFormItemViewModel
           ' The formula is fetched lazily on first read. ReadValidFormula is an Async Sub and is
           ' not awaited, so this getter returns whatever the model holds now, which may not be
           ' loaded yet. Bindings refresh when the read completes. The Reading flag stops a
-          ' second request while one is pending. Items in the AddedDeleted state never fetch.
-          If Not (ItemModel.ObjectState = ObjectStateEnum.AddedDeleted) AndAlso ItemModel.ValidFormula_Read = False AndAlso ItemModel.ValidFormula_Reading = False Then
+          ' second request while one is pending. Items not yet saved (Added) never fetch.
+          If Not (ItemModel.ObjectState = ObjectStateEnum.Added) AndAlso ItemModel.ValidFormula_Read = False AndAlso ItemModel.ValidFormula_Reading = False Then
             ReadValidFormula()
           End If
           Return ItemModel.ValidFormula

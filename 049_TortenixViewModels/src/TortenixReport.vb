@@ -214,22 +214,25 @@ Public Class TortenixReport
     End Sub
 
     ''' <summary>
-    ''' Only value, name and direction are copied. A command with no parameters gives a zero-length
-    ''' array.
+    ''' Only name and value are copied, as input parameters. The model carries Boolean, Date and
+    ''' Guid values; a value of any other type goes with its name and type only. A command with
+    ''' no parameters gives an empty list.
     ''' </summary>
-    Private Function getSqlParameters(ByVal sqlCommand As SqlClient.SqlCommand) As SQLParameterModel()
+    Private Function getSqlParameters(ByVal sqlCommand As SqlClient.SqlCommand) As List(Of SQLParameterModel)
 
-        Dim ReplyObject(sqlCommand.Parameters.Count - 1) As SQLParameterModel
-        Dim DataParametersIndex As Int16 = 0
+        Dim ReplyObject As New List(Of SQLParameterModel)
         Dim SqlParameter As SqlClient.SqlParameter
         For Each SqlParameter In sqlCommand.Parameters
             With SqlParameter
-                Dim SQLParam As New SQLParameterModel
-                SQLParam.Value = .Value
-                SQLParam.ParameterName = .ParameterName
-                SQLParam.Direction = .Direction
-                ReplyObject(DataParametersIndex) = SQLParam
-                DataParametersIndex += 1
+                If TypeOf .Value Is Boolean Then
+                    ReplyObject.Add(New SQLParameterModel(.ParameterName, CBool(.Value), GetType(Boolean)))
+                ElseIf TypeOf .Value Is Date Then
+                    ReplyObject.Add(New SQLParameterModel(.ParameterName, CDate(.Value), GetType(Date)))
+                ElseIf TypeOf .Value Is Guid Then
+                    ReplyObject.Add(New SQLParameterModel(.ParameterName, CType(.Value, Guid), GetType(Guid)))
+                Else
+                    ReplyObject.Add(New SQLParameterModel With {.ParameterName = SqlParameter.ParameterName, .ParameterDataType = If(SqlParameter.Value Is Nothing, "", SqlParameter.Value.GetType.ToString)})
+                End If
             End With
         Next
         Return ReplyObject
@@ -376,7 +379,7 @@ Public Class TortenixReport
             Dim SQLcommandmodel As New SQLCommandModel
             SQLcommandmodel.Commandtext = Me.m_ReportSQLCommand.CommandText
             SQLcommandmodel.CommandTimeout = Me.m_ReportSQLCommand.CommandTimeout
-            SQLcommandmodel.Commandtype = Me.m_ReportSQLCommand.CommandType
+            SQLcommandmodel.isProceedure = (Me.m_ReportSQLCommand.CommandType = System.Data.CommandType.StoredProcedure)
             SQLcommandmodel.SQLParameterModels = getSqlParameters(m_ReportSQLCommand)
             Dim ReportDataCreationReply = Await SQLProxy.ExecuteSelectQueryAsync(SQLcommandmodel)
 

@@ -221,6 +221,21 @@ Partial Public Class TuitionApplicantViewModel
   End Property
 
   ''' <summary>
+  ''' Loads this tuition's billings once, as HireViewModel.LoadLookupHireBillingAsync does for a
+  ''' hire: the collection is assigned before the fetch, so a later call returns early even if
+  ''' this fetch failed.
+  ''' </summary>
+  Public Async Function LoadLookupTuitionBillingAsync() As Task(Of ServerReplyContext)
+    If TuitionBillingViewModelCollection IsNot Nothing Then Return New ServerReplyContext
+    TuitionBillingViewModelCollection = New TuitionBillingViewModelCollection(ParentCollection.ParentRecordCardViewModel, ParentCollection.ParentContainerViewModel, Me, True)
+    Dim oServerReply As ServerReplyContext = Await TuitionBillingViewModelCollection.GetItemsByTuitionApplicant(TuitionApplicant)
+    If Not oServerReply.Success Then
+      BaseViewModel.DisplayErrorMessage("Load Tuition Billing", oServerReply.ErrorContext, Nothing)
+    End If
+    Return oServerReply
+  End Function
+
+  ''' <summary>
   ''' Reads ActivityDebtor, which dereferences LKTuitionApplicantViewModel without a null check.
   ''' This needs the lookup to be present.
   ''' </summary>

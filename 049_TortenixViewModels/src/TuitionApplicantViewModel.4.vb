@@ -344,9 +344,7 @@ Partial Public Class TuitionApplicantViewModel
                     ' The fetch runs on a worker thread and this getter returns at once. The
                     ' first read after PupilID changes therefore still yields the previous
                     ' item or Nothing, and the loaded item only appears on a later read.
-                    Task.Run(Async Function()
-                                 m_PupilID_PupilLK = Await GetLKItemAsync(Of LKPupilViewModel)(PupilID)
-                             End Function)
+                    Task.Run(Function() EnsurePupilID_PupilLKLoaded())
                 End If
             End If
 

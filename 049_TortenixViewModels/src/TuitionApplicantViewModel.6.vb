@@ -15,12 +15,9 @@ Partial Public Class TuitionApplicantViewModel
             ' cached now. That means the old booker's record, or Nothing, until the fetch
             ' completes. Each read made before then starts another fetch.
             If Booker IsNot Nothing AndAlso (m_Booker_BookerLK Is Nothing OrElse m_Booker_BookerLK.ID <> Booker) Then
-                System.Threading.Tasks.Task.Run(Async Function()
-                                                    ' This writes the field directly, not through the
-                                                    ' setter, so a fetched record never changes Booker
-                                                    ' and never raises the Modified flags.
-                                                    m_Booker_BookerLK = Await LookupBookerViewModel.GetLKBooker(Booker)
-                                                End Function)
+                ' The fetch writes the field directly, not through the setter, so a fetched
+                ' record never changes Booker and never raises the Modified flags.
+                System.Threading.Tasks.Task.Run(Function() EnsureBooker_BookerLKLoaded())
             End If
 
             ' Callers reading straight after Booker changes can get the previous booker's record.

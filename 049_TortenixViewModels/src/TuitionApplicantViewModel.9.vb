@@ -28,12 +28,9 @@ Partial Public Class TuitionApplicantViewModel
             ' background task stores its result. Until then the condition stays true, so every
             ' read in that window starts another load.
             If Me.Debtor IsNot Nothing AndAlso (Me.m_Debtor_DebtorLK Is Nothing OrElse Me.m_Debtor_DebtorLK.ID <> Me.Debtor) Then
-                Task.Run(Async Function()
-                             ' This writes the backing field, not the property, so the setter
-                             ' logic never runs here. A completed load never changes Debtor and
-                             ' never sets Modified.
-                             Me.m_Debtor_DebtorLK = Await LKDebtorViewModel.LoadByPrimaryKey(Me.Debtor, Me.EnsembleViewModel(), True)
-                         End Function)
+                ' The load writes the backing field, not the property, so the setter logic
+                ' never runs here. A completed load never changes Debtor and never sets Modified.
+                Task.Run(Function() EnsureDebtor_DebtorLKLoaded())
             End If
             Return Me.m_Debtor_DebtorLK
         End Get

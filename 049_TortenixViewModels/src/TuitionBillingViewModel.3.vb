@@ -674,7 +674,8 @@ Partial Public Class TuitionBillingViewModel
                      Dim TmpTuitionApplicant = Me.TuitionApplicant
 
                      'Retrieve the LK value
-                     Dim LK = Await Task.Run(Function() LKTuitionApplicantDataProxy.GetByID(TmpTuitionApplicant))
+                     Dim Reply = Await New TuitionApplicantProxy().TuitionApplicantLookupItemAsync(TmpTuitionApplicant, False)
+                     Dim LK As LKTuitionApplicantViewModel = If(Reply.Success, New LKTuitionApplicantViewModel With {.LKTuitionApplicantModel = Reply.Model}, Nothing)
 
                      'Then check if the ID has changed while this Async call has been processing (only set the result if it hasn't changed)
                      If TmpTuitionApplicant = Me.TuitionApplicant Then Me.TuitionApplicant_TuitionApplicantLK = LK

@@ -342,9 +342,7 @@ Partial Public Class TuitionBillingViewModel
           ' once with whatever is cached: Nothing on the first read, or the previous debtor
           ' after Debtor changes. The fetched item is stored in the field only when the task
           ' finishes, so only a later read sees it.
-          Task.Run(Async Function() As Task
-                     m_Debtor_DebtorLK = Await DataProxy.DataProxy.CreateDataProxy(0).GetItem(Of DebtorModel, LKDebtorViewModel)(Debtor)
-                   End Function)
+          Task.Run(Function() EnsureDebtor_DebtorLKLoaded())
         End If
       End If
 

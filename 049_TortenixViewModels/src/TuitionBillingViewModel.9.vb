@@ -569,10 +569,8 @@ Partial Public Class TuitionBillingViewModel
                 Else                    'retrieve model object
                     ' The lookup runs on a background task that nobody awaits, so this getter
                     ' never blocks. The result only appears on a later read, after
-                    ' RetrieveLKPackage_PackageLK has stored it.
-                    Task.Run(Async Function()
-                                 Await RetrieveLKPackage_PackageLK()
-                             End Function)
+                    ' EnsurePackage_PackageLKLoaded has stored it.
+                    Task.Run(Function() EnsurePackage_PackageLKLoaded())
                 End If
             End If
             ' This may return Nothing or the object for the previous Package ID while the

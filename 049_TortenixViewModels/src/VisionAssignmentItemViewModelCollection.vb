@@ -85,7 +85,7 @@ Public Class VisionAssignmentItemViewModelCollection
         If ParentRecordCardViewModel Is Nothing = False Then
             ' This adds one stage for the whole list, however many items are pending, and nothing
             ' when none are.
-            If vmList.Count(Function(x) x.ItemModelBase Is Nothing = False AndAlso x.ItemModelBase.IsAddedOrModifiedOrDeleted = True) <> 0 Then
+            If vmList.Where(Function(x) x.ItemModelBase Is Nothing = False AndAlso x.ItemModelBase.IsAddedOrModifiedOrDeleted = True).Count <> 0 Then
                 ParentRecordCardViewModel.UpdateStages += 1
             End If
         End If

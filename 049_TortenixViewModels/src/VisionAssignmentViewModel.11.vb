@@ -172,7 +172,7 @@ Partial Public Class VisionAssignmentViewModel
             ' The Partner and Moderator display names are raised along with the teacher ones, so
             ' every binding that reads the teacher list updates once it is loaded.
             RaisePropertyChanged(NameOf(AvailableTeacherLK))
-            RaisePropertyChanged(NameOf(Teacher_DisplayName))
+            RaisePropertyChanged("Teacher_DisplayName")
             RaisePropertyChanged(NameOf(TeacherID_DisplayName))
             RaisePropertyChanged(NameOf(Partner_DisplayName))
             RaisePropertyChanged(NameOf(Moderator_DisplayName))
@@ -192,8 +192,8 @@ Partial Public Class VisionAssignmentViewModel
                 Me.VisionWorkflowItemLK = New List(Of LKVisionWorkflowItemViewModel)
             End If
             RaisePropertyChanged(NameOf(AvailableVisionWorkflowItemLK))
-            RaisePropertyChanged(NameOf(VisionWorkflowItem_DisplayName))
-            RaisePropertyChanged(NameOf(VisionWorkflowItem_DisplayName))
+            RaisePropertyChanged("VisionWorkflowItem_DisplayName")
+            RaisePropertyChanged("VisionWorkflowItem_DisplayName")
 
         End If
 

@@ -120,7 +120,7 @@ Partial Public Class ExamSessionViewModel
             Return Context
         End If
 
-        If Me.ServiceType_ServiceTypeCategory <> Enums.ServiceTypeCategories.Exams Then
+        If Me.ServiceType_ServiceTypeCategory <> ServiceTypeModel.ServiceTypeCategoryEnum.ExamsSessions Then
             Context.SetError("Save ExamSession", "Please select a Service Type with an Exam Category Type", "")
             Return Context
         End If

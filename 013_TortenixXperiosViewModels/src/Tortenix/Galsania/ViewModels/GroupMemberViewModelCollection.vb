@@ -14,7 +14,7 @@ Partial Public Class GroupMemberViewModelCollection
       Dim Reply = Await dp.GroupMemberLookupByGroupIDAsync(GroupID)
       If Not Reply.Success Then Return Reply.ToServerReplyContext
       For Each Info In Reply.ModelList
-        If Not ClearList AndAlso Me.VmList.Any(Function(v) v.FoundationID = Info.ID) Then Continue For
+        If Not ClearList AndAlso Me.VmList.Any(Function(v) v.ID = Info.ID) Then Continue For
         Await New GroupMemberViewModel(Me, True, Nothing, New LKGroupMemberViewModel With {.LKGroupMemberModel = Info}, False).InitialiseDataloadAsync
       Next
     End Using
@@ -27,7 +27,7 @@ Partial Public Class GroupMemberViewModelCollection
       Dim Reply = Await dp.GroupMemberLookupByInterestSourceAsync(InterestSource)
       If Not Reply.Success Then Return Reply.ToServerReplyContext
       For Each Info In Reply.ModelList
-        If Not ClearList AndAlso Me.VmList.Any(Function(v) v.FoundationID = Info.ID) Then Continue For
+        If Not ClearList AndAlso Me.VmList.Any(Function(v) v.ID = Info.ID) Then Continue For
         Await New GroupMemberViewModel(Me, True, Nothing, New LKGroupMemberViewModel With {.LKGroupMemberModel = Info}, False).InitialiseDataloadAsync
       Next
     End Using
@@ -40,7 +40,7 @@ Partial Public Class GroupMemberViewModelCollection
       Dim Reply = Await dp.GroupMemberLookupByLeaveReasonAsync(LeaveReason)
       If Not Reply.Success Then Return Reply.ToServerReplyContext
       For Each Info In Reply.ModelList
-        If Not ClearList AndAlso Me.VmList.Any(Function(v) v.FoundationID = Info.ID) Then Continue For
+        If Not ClearList AndAlso Me.VmList.Any(Function(v) v.ID = Info.ID) Then Continue For
         Await New GroupMemberViewModel(Me, True, Nothing, New LKGroupMemberViewModel With {.LKGroupMemberModel = Info}, False).InitialiseDataloadAsync
       Next
     End Using
@@ -53,7 +53,7 @@ Partial Public Class GroupMemberViewModelCollection
       Dim Reply = Await dp.GroupMemberLookupByAdditionalInformationFormAsync(AdditionalInformationForm)
       If Not Reply.Success Then Return Reply.ToServerReplyContext
       For Each Info In Reply.ModelList
-        If Not ClearList AndAlso Me.VmList.Any(Function(v) v.FoundationID = Info.ID) Then Continue For
+        If Not ClearList AndAlso Me.VmList.Any(Function(v) v.ID = Info.ID) Then Continue For
         Await New GroupMemberViewModel(Me, True, Nothing, New LKGroupMemberViewModel With {.LKGroupMemberModel = Info}, False).InitialiseDataloadAsync
       Next
     End Using
