@@ -19,6 +19,10 @@ Partial Public Class AddPupilManagerViewModel
         Private m_TeachingGroup_TeachingGroupLK As LKTeachingGroupViewModel
 
         Public Property AddPupilManagerViewModel As AddPupilManagerViewModel
+
+        Public Sub New(AddPupilManagerViewModel As AddPupilManagerViewModel)
+            Me.AddPupilManagerViewModel = AddPupilManagerViewModel
+        End Sub
         Public Property FirstName As String
             Get
                 Return m_FirstName
@@ -216,7 +220,7 @@ Partial Public Class AddPupilManagerViewModel
                 ' Returns Nothing until LoadLookupsAsync has run. After that the list is never
                 ' Nothing, because a failed load stores an empty list.
                 If AddPupilManagerViewModel.GenderLK IsNot Nothing Then
-                    Dim bAvailable As List(Of LKGenderViewModel) = AddPupilManagerViewModel.GenderLK.Where(Function(x) x.GenderCategory = 10).ToList
+                    Dim bAvailable As List(Of LKGenderViewModel) = AddPupilManagerViewModel.GenderLK.ToList
                     Return bAvailable
                 End If
                 Return Nothing
@@ -302,6 +306,28 @@ Partial Public Class AddPupilManagerViewModel
                     Return bAvailable
                 End If
                 Return Nothing
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' The selected teaching group; selecting one sets TeachingGroup to its ID.
+        ''' </summary>
+        Public Property TeachingGroup_TeachingGroupLK As LKTeachingGroupViewModel
+            Get
+                Return m_TeachingGroup_TeachingGroupLK
+            End Get
+            Set(value As LKTeachingGroupViewModel)
+                If ChangePropertyValue(Of LKTeachingGroupViewModel)(m_TeachingGroup_TeachingGroupLK, value) Then
+                    RaisePropertyChanged("TeachingGroup_TeachingGroupLK")
+                    RaisePropertyChanged("TeachingGroup_DisplayName")
+                    If value IsNot Nothing Then TeachingGroup = value.ID
+                End If
+            End Set
+        End Property
+
+        Public ReadOnly Property TeachingGroup_DisplayName As String
+            Get
+                Return If(TeachingGroup_TeachingGroupLK Is Nothing, "", TeachingGroup_TeachingGroupLK.TeachingGroupDsc)
             End Get
         End Property
 
@@ -841,7 +867,7 @@ Partial Public Class AddPupilManagerViewModel
             Return New CommandReplyContext(True)
         ElseIf CStr(Param) = "ImportFile" Then
             'Get the file selected
-            Dim filenames As Dictionary(Of String, String) = CType(Bootstrapper.Resolve(GetType(IViewLoader)), IViewLoader).GetFilesDialog("Excel files (*.xlsx;*.xls)|*.xlsx;*.xls")
+            Dim filenames As Dictionary(Of String, String) = CType(Bootstrapper.Resolve(GetType(IViewLoader)), IViewLoader).GetFilesDialog("Excel files (*.xlsx;*.xls)|*.xlsx;*.xls", "")
             If filenames.Count > 0 Then
                 ' Only the first chosen file is imported.
                 ProcessImport(filenames.FirstOrDefault.Key)
@@ -928,9 +954,9 @@ Partial Public Class AddPupilManagerViewModel
             Dim pupil As New AddPupilViewModel(Me)
             Dim iSubject = SubjectLK.Where(Function(x) x.SubjectDsc = pupilWB.Subject).FirstOrDefault
             If iSubject Is Nothing Then
-                ' An unmatched subject, gender or teaching group is stored as AppGuid.Empty
+                ' An unmatched subject, gender or teaching group is stored as Guid.Empty
                 ' rather than Nothing.
-                pupil.Subject = AppGuid.Empty
+                pupil.Subject = Guid.Empty
             Else
                 pupil.Subject = iSubject.ID
             End If
@@ -940,13 +966,13 @@ Partial Public Class AddPupilManagerViewModel
             ' String.StartsWith throws if the cell value is Nothing.
             Dim iGender = GenderLK.Where(Function(x) x.GenderDsc.StartsWith(pupilWB.Gender)).FirstOrDefault
             If iGender Is Nothing Then
-                pupil.Gender = AppGuid.Empty
+                pupil.Gender = Guid.Empty
             Else
                 pupil.Gender = iGender.ID
             End If
             Dim iTeachingGroup = TeachingGroupLK.Where(Function(x) x.TeachingGroupDsc = pupilWB.TeachingGroup).FirstOrDefault
             If iTeachingGroup Is Nothing Then
-                pupil.TeachingGroup = AppGuid.Empty
+                pupil.TeachingGroup = Guid.Empty
             Else
                 pupil.TeachingGroup = iTeachingGroup.ID
             End If

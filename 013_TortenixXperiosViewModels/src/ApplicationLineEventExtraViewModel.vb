@@ -620,7 +620,7 @@ Public Class ApplicationLineEventExtraViewModel : Inherits ListModifyItemBaseVie
                     ' cached now, which may be Nothing or the previous add-on, and starts a
                     ' background load. When that load finishes it raises change notices so
                     ' bindings read the property again.
-                    Task.Run(Async Function() Await EnsureEventExtra_EventExtraLKLoadedAsync())
+                    Task.Run(Function() EnsureEventExtra_EventExtraLKLoadedAsync())
                 End If
             Else
                 ' With no add-on chosen the cached lookup is dropped, so every EventExtra_ value
@@ -1319,7 +1319,7 @@ Public Class ApplicationLineEventExtraViewModel : Inherits ListModifyItemBaseVie
             'Retrieve the record from the data store.
             BeforeGetItem()
 
-            Dim retObj = Await New ApplicationLineEventExtraProxy(UseMaster, False).GetApplicationLineEventExtraAsync(ID)
+            Dim retObj = Await New ApplicationLineEventExtraProxy(UseMaster, False).GetApplicationLineEventExtraModelAsync(ID)
             If retObj.Success Then
                 ' The service can succeed yet return no record. That case is turned into a failure
                 ' with a not-found message. It returns before ItemModel is touched, so the current
@@ -1387,7 +1387,7 @@ Public Class ApplicationLineEventExtraViewModel : Inherits ListModifyItemBaseVie
 
             'Update the record in the data store.
             Result = Await New ApplicationLineEventExtraProxy(UseMaster, False) _
-                                .UpdateApplicationLineEventExtraAsync(ItemModel)
+                                .UpdateApplicationLineEventExtraModelAsync(ItemModel)
 
             If Result.Success Then
 

@@ -63,7 +63,7 @@ Public Class ApplicationLineEventExtraViewModelCollection
         Dim ApplicationLineEventExtraProxy As New DataProxy.ApplicationLineEventExtraProxy(UseMaster, False)
 
         ' Get the data
-        ServerReply = Await ApplicationLineEventExtraProxy.GetApplicationLineEventExtraAsync(ID)
+        ServerReply = Await ApplicationLineEventExtraProxy.GetApplicationLineEventExtraModelAsync(ID)
         ' On failure or with no model, the list is left as it was.
         If ServerReply.Success = False OrElse ServerReply.Model Is Nothing Then Return ServerReply
 
@@ -92,7 +92,7 @@ Public Class ApplicationLineEventExtraViewModelCollection
         Using ApplicationLineEventExtraProxy As New DataProxy.ApplicationLineEventExtraProxy(UseMaster, False)
 
             ' Get the data
-            ServerReply = Await ApplicationLineEventExtraProxy.GetApplicationLineEventExtraListAsync(XperiosViewModel.IncludeArchive, Offset, Take)
+            ServerReply = Await ApplicationLineEventExtraProxy.GetApplicationLineEventExtraModelListAsync(XperiosViewModel.IncludeArchive, Offset, Take)
 
             ' Load list
             Await LoadListAsync(ServerReply, Offset = 0)
@@ -110,7 +110,7 @@ Public Class ApplicationLineEventExtraViewModelCollection
         Dim ApplicationLineEventExtraProxy As New DataProxy.ApplicationLineEventExtraProxy(UseMaster, False)
 
         ' Get the data
-        ServerReply = Await ApplicationLineEventExtraProxy.GetApplicationLineEventExtraByApplicationLineAsync(ApplicationLine)
+        ServerReply = Await ApplicationLineEventExtraProxy.GetApplicationLineEventExtraModelListByApplicationLineAsync(ApplicationLine)
 
         ' Load list
         Await LoadListAsync(ServerReply)
@@ -129,7 +129,7 @@ Public Class ApplicationLineEventExtraViewModelCollection
         Dim ApplicationLineEventExtraProxy As New DataProxy.ApplicationLineEventExtraProxy(UseMaster, False)
 
         ' Get the data
-        ServerReply = Await ApplicationLineEventExtraProxy.GetApplicationLineEventExtraByEventExtraAsync(EventExtra)
+        ServerReply = Await ApplicationLineEventExtraProxy.GetApplicationLineEventExtraModelListByEventExtraAsync(EventExtra)
 
         ' Load list
         Await LoadListAsync(ServerReply)
@@ -200,7 +200,7 @@ Public Class ApplicationLineEventExtraViewModelCollection
         ' Check for models to save
         If ModelList.Count > 0 Then
             ' Models saved as a group
-            ServerReply = Await ApplicationLineEventExtraProxy.UpdateApplicationLineEventExtraListAsync(ModelList)
+            ServerReply = Await ApplicationLineEventExtraProxy.UpdateApplicationLineEventExtraModelListAsync(ModelList)
 
             ' Update any models with any serverside changes
             For Each ViewModel In VmList.Where(Function(x) (x.ItemModelBase IsNot Nothing) AndAlso (x.ItemModelBase.WasAddedOrModifiedOrDeleted = True))

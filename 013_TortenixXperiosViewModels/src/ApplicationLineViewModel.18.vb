@@ -51,22 +51,6 @@ Partial Public Class ApplicationLineViewModel
         End Get
     End Property
 
-    Public ReadOnly Property ActivityRate_FreeIfPupilInGroup_Visible As Boolean
-        Get
-            Select Case Me.UserCodeCheckVisibility(NameOf(Me.ActivityRate_FreeIfPupilInGroup))
-                Case TortenixCoreEnums.CheckVisibilityEnum.NotVisible
-                    Return False
-                Case TortenixCoreEnums.CheckVisibilityEnum.Visible
-                    Return True
-                Case TortenixCoreEnums.CheckVisibilityEnum.UseDefault
-                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.Edit Then
-                    End If
-                Case Else
-                    Return False
-            End Select
-            Return True
-        End Get
-    End Property
 
     Public Property AuditionTimeSlot_AuditionTimeSlotLK As LKAuditionTimeSlotViewModel
         Get

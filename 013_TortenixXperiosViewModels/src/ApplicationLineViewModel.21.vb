@@ -405,12 +405,7 @@ Partial Public Class ApplicationLineViewModel
                     ' old cache. That is Nothing on the first read, or the previous contact after
                     ' Contact2ID changes. Every read before the load finishes sees the same
                     ' mismatch and starts another load.
-                    Task.Run(
-                      Async Function()
-                          ' The cache is written from a pool thread when the load completes. Only
-                          ' reads made after that point see the new contact.
-                          m_Contact2ID_ContactLK = Await LKContactViewModel.GetLKContactAsync(Contact2ID)
-                      End Function)
+                    Task.Run(Function() EnsureContact2ID_ContactLKLoadedAsync())
                 End If
             Else
                 ' Clearing here keeps a stale contact from showing after Contact2ID has been set

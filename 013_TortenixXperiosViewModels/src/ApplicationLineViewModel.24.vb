@@ -27,14 +27,7 @@ Partial Public Class ApplicationLineViewModel
                 ' before, which is Nothing or a line for a different ID. The loaded model appears
                 ' only on a later read, and every read before the fetch completes starts another
                 ' fetch.
-                System.Threading.Tasks.Task.Run(Async Function()
-                                                    Dim repLKDLInvoiceLine As XperiosAppRepository.ILKDLInvoiceLineRepository = XperiosBootstrapper.Factory.GetAppRepository.LKDLInvoiceLineRepository()
-                                                    ' InvoiceLineTransID is read when the task runs, not
-                                                    ' when the getter ran, so an ID changed in between
-                                                    ' is the one fetched. Whichever fetch completes last
-                                                    ' sets the field.
-                                                    m_InvoiceLineTransID_DLInvoiceLineLK = Await repLKDLInvoiceLine.GetModelAsync(Me.InvoiceLineTransID)
-                                                End Function)
+                System.Threading.Tasks.Task.Run(Function() EnsureInvoiceLineTransID_DLInvoiceLineLKLoadedAsync())
                 Return m_InvoiceLineTransID_DLInvoiceLineLK
             Else
                 ' With no ID the cache is dropped, so clearing the link also clears every derived

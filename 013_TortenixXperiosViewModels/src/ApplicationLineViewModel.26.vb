@@ -346,16 +346,7 @@ Partial Public Class ApplicationLineViewModel
                 If m_ExamSessionTimeSlot_ExamSessionTimeSlotLK Is Nothing OrElse m_ExamSessionTimeSlot_ExamSessionTimeSlotLK.ID <> ExamSessionTimeSlot Then
                     ' The load runs on a thread-pool task and is not awaited. The getter returns
                     ' at once.
-                    Task.Run(
-                    Async Function() As Task
-                        ' Using releases the DB lock when the block ends, including when the load
-                        ' throws.
-                        Using (Bootstrapper.GetDBLock())
-
-                            m_ExamSessionTimeSlot_ExamSessionTimeSlotLK = Await Bootstrapper.DBProxy.ApplicationLine_GetExamSessionTimeSlotLK(Me)
-
-                        End Using
-                    End Function)
+                    Task.Run(Function() EnsureExamSessionTimeSlot_ExamSessionTimeSlotLKLoadedAsync())
                 End If
             End If
 

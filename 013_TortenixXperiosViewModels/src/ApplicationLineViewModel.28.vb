@@ -552,9 +552,7 @@ Partial Public Class ApplicationLineViewModel
 					' returns the current cached value (Nothing or an earlier pupil) until
 					' PupilID_PopulatePupilLK has finished. Anything bound to this property sees
 					' the new pupil only on a later read.
-					Task.Run(Async Function()
-								 Await Me.PupilID_PopulatePupilLK()
-							 End Function)
+					Task.Run(Function() EnsurePupilID_PupilLKLoadedAsync())
 				End If
 
 			Else

@@ -91,7 +91,7 @@ Partial Public Class ApplicationLineViewModel
     Protected Friend Async Function GetLinkedTablesAsync() As Task(Of ServerReplyContext)
 
         'Load Lookups for all descendant ViewModels
-        If Me.IncludeDependantsMask And IncludedDependantsFlag.Flag001 Then
+        If Me.IncludeDependantsMask And ApplicationLineDependantEnum.ApplicationLineContactConsentModel Then
             Await Me.ApplicationLineContactConsentViewModelCollection.LoadLookupsAsync
             Await Me.ApplicationLineContactConsentViewModelCollection.InitialiseDataloadAsync
 
@@ -119,9 +119,9 @@ Partial Public Class ApplicationLineViewModel
     ''' </summary>
     ''' <returns>Success status.</returns>
     Protected Overrides Async Function LoadLinkedTablesAsync() As Task(Of ServerReplyContext)
-        ' Uses the same Flag001 bit as GetLinkedTablesAsync. When the bit is clear, the
+        ' Uses the same ApplicationLineContactConsentModel bit as GetLinkedTablesAsync. When the bit is clear, the
         ' consent collection is not touched.
-        If Me.IncludeDependantsMask And IncludedDependantsFlag.Flag001 Then
+        If Me.IncludeDependantsMask And ApplicationLineDependantEnum.ApplicationLineContactConsentModel Then
             Await Me.ApplicationLineContactConsentViewModelCollection.LoadDependantListAsync(Me.ItemModel.ApplicationLineContactConsentModels)
         End If
 

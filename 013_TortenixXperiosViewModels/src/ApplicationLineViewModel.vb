@@ -260,7 +260,7 @@ Partial Public Class ApplicationLineViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.PropertyVisible
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.PropertyDefault
-                    Dim intViewMode As Core.ViewModels.TortenixCoreEnums.ViewModeEnum = ViewMode()
+                    Dim intViewMode As TortenixCoreEnums.ViewModeEnum = ViewMode()
                     ' Under the default rule this Boolean stays visible in every view mode, so
                     ' unlike the cost fields a False value is still shown in View mode.
                     Return True

@@ -44,7 +44,7 @@ Partial Public Class ApplicationLineViewModelCollection
 
       ' Display names are resolved against this list, so they are refreshed along with it.
       Me.RaisePropertyChanged(NameOf(AvailableActivityRateLK))
-      Me.RaisePropertyChanged(NameOf(ActivityRate_DisplayName))
+      Me.RaisePropertyChanged("ActivityRate_DisplayName")
     End With
 
     With Await New BursaryProxy(Me.UseMaster, False).BursaryLookupAsync("")
@@ -61,8 +61,8 @@ Partial Public Class ApplicationLineViewModelCollection
 
       Me.RaisePropertyChanged(NameOf(AvailableBursaryLK))
       ' One bursary list serves both bursary display names.
-      Me.RaisePropertyChanged(NameOf(Bursary1_DisplayName))
-      Me.RaisePropertyChanged(NameOf(Bursary2_DisplayName))
+      Me.RaisePropertyChanged("Bursary1_DisplayName")
+      Me.RaisePropertyChanged("Bursary2_DisplayName")
     End With
 
     With Await New ExamBoardCentreProxy(Me.UseMaster, False).ExamBoardCentreLookupAsync("")
@@ -78,7 +78,7 @@ Partial Public Class ApplicationLineViewModelCollection
       End If
 
       Me.RaisePropertyChanged(NameOf(AvailableExamBoardCentreLK))
-      Me.RaisePropertyChanged(NameOf(ExamCentre_DisplayName))
+      Me.RaisePropertyChanged("ExamCentre_DisplayName")
     End With
 
     With Await New ExamBoardGradeProxy(Me.UseMaster, False).ExamBoardGradeLookupAsync("")
@@ -94,7 +94,7 @@ Partial Public Class ApplicationLineViewModelCollection
       End If
 
       Me.RaisePropertyChanged(NameOf(AvailableExamBoardGradeLK))
-      Me.RaisePropertyChanged(NameOf(ExamBoardGrade_DisplayName))
+      Me.RaisePropertyChanged("ExamBoardGrade_DisplayName")
     End With
 
     With Await New GenderProxy(Me.UseMaster, False).GenderLookupAsync("")
@@ -110,7 +110,7 @@ Partial Public Class ApplicationLineViewModelCollection
       End If
 
       Me.RaisePropertyChanged(NameOf(AvailableGenderLK))
-      Me.RaisePropertyChanged(NameOf(Gender_DisplayName))
+      Me.RaisePropertyChanged("Gender_DisplayName")
     End With
 
     With Await New TortenixFormProxy(Me.UseMaster, False).TortenixFormLookupAsync("")
@@ -127,9 +127,9 @@ Partial Public Class ApplicationLineViewModelCollection
 
       Me.RaisePropertyChanged(NameOf(AvailableTortenixFormLK))
       ' One form list serves all three form display names.
-      Me.RaisePropertyChanged(NameOf(AdditionalInformationForm_DisplayName))
-      Me.RaisePropertyChanged(NameOf(HireInformationForm_DisplayName))
-      Me.RaisePropertyChanged(NameOf(MedicalInformationForm_DisplayName))
+      Me.RaisePropertyChanged("AdditionalInformationForm_DisplayName")
+      Me.RaisePropertyChanged("HireInformationForm_DisplayName")
+      Me.RaisePropertyChanged("MedicalInformationForm_DisplayName")
     End With
 
     With Await New ResourceGroupProxy(Me.UseMaster, False).ResourceGroupLookupAsync("")
@@ -145,7 +145,7 @@ Partial Public Class ApplicationLineViewModelCollection
       End If
 
       Me.RaisePropertyChanged(NameOf(AvailableResourceGroupLK))
-      Me.RaisePropertyChanged(NameOf(ResourceGroup_DisplayName))
+      Me.RaisePropertyChanged("ResourceGroup_DisplayName")
     End With
 
     With Await New ServiceTypeProxy(Me.UseMaster, False).ServiceTypeLookupAsync("")
@@ -161,7 +161,7 @@ Partial Public Class ApplicationLineViewModelCollection
       End If
 
       Me.RaisePropertyChanged(NameOf(AvailableServiceTypeLK))
-      Me.RaisePropertyChanged(NameOf(ServiceType_DisplayName))
+      Me.RaisePropertyChanged("ServiceType_DisplayName")
     End With
 
     With Await New SubjectProxy(Me.UseMaster, False).SubjectLookupAsync("")
@@ -177,7 +177,7 @@ Partial Public Class ApplicationLineViewModelCollection
       End If
 
       Me.RaisePropertyChanged(NameOf(AvailableSubjectLK))
-      Me.RaisePropertyChanged(NameOf(Subject_DisplayName))
+      Me.RaisePropertyChanged("Subject_DisplayName")
     End With
 
     With Await New VATCodeProxy(Me.UseMaster, False).VATCodeLookupAsync("")
@@ -193,7 +193,7 @@ Partial Public Class ApplicationLineViewModelCollection
       End If
 
       Me.RaisePropertyChanged(NameOf(AvailableVATCodeLK))
-      Me.RaisePropertyChanged(NameOf(VATCode_DisplayName))
+      Me.RaisePropertyChanged("VATCode_DisplayName")
     End With
 
     ' This is reached only if no fetch throws. After an exception the flag stays False, and the

@@ -333,7 +333,7 @@ Partial Public Class ApplicationLineViewModelCollection
     Dim Proxy As New ApplicationLineProxy(UseMaster)
 
     'Create async task to the function
-    Dim ReplyContext = Await Proxy.GetApplicationLineByContact2IDAsync(Contact2ID, IncludeApplicationLineDependantsMask)
+    Dim ReplyContext = Await Proxy.GetApplicationLineModelListByContact2IDAsync(Contact2ID, IncludeApplicationLineDependantsMask)
 
     'Load Reply
     Await LoadListAsync(ReplyContext, True)
@@ -361,7 +361,7 @@ Partial Public Class ApplicationLineViewModelCollection
     Dim Proxy As New ApplicationLineProxy(UseMaster)
 
     'Create async task to the function
-    Dim ReplyContext = Await Proxy.GetApplicationLineByInvoiceLineTransIDAsync(InvoiceLineTransID, IncludeApplicationLineDependantsMask)
+    Dim ReplyContext = Await Proxy.GetApplicationLineModelListByInvoiceLineTransIDAsync(InvoiceLineTransID, IncludeApplicationLineDependantsMask)
 
     'Load Reply
     Await LoadListAsync(ReplyContext, True)

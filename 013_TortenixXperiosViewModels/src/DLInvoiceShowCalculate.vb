@@ -18,8 +18,8 @@ Public Class DLInvoiceShowCalculate
         End Get
         Set(ByVal value As DLInvoiceViewModel)
 
-            ' Notification is raised only when SetPropertyValue reports a change.
-            If SetPropertyValue(m_DLInvoiceViewModel, value) Then
+            ' Notification is raised only when ChangePropertyValue reports a change.
+            If ChangePropertyValue(m_DLInvoiceViewModel, value) Then
                 RaisePropertyChanged("DLInvoiceViewModel")
             End If
         End Set
@@ -35,7 +35,7 @@ Public Class DLInvoiceShowCalculate
         End Get
         Set(ByVal value As DLInvoiceLineViewModel)
 
-            If SetPropertyValue(m_DLInvoiceLineViewModel, value) Then
+            If ChangePropertyValue(m_DLInvoiceLineViewModel, value) Then
                 RaisePropertyChanged("DLInvoiceLineViewModel")
             End If
         End Set

@@ -113,7 +113,7 @@ Partial Public Class DLInvoiceViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return Me.AcademicYear_AcademicYearLK?.OpenPupilProgression
+                Return Me.AcademicYear_AcademicYearLK?.OpenProgression
             End If
         End Get
     End Property

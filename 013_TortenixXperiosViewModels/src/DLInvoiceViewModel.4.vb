@@ -744,11 +744,18 @@ Partial Public Class DLInvoiceViewModel
 #Region "tblDebtor"
 
     ''' <summary>
-    ''' This overload always passes -1. A caller that needs a different argument must call the
-    ''' overload directly.
+    ''' A cached lookup whose ID matches Debtor is reused; on failure the previous lookup stays.
     ''' </summary>
     Public Async Function EnsureDebtor_DebtorLKLoadedAsync() As System.Threading.Tasks.Task
-        Await EnsureDebtor_DebtorLKLoadedAsync(-1)
+        If Me.m_Debtor_DebtorLK IsNot Nothing AndAlso Me.m_Debtor_DebtorLK.ID = Me.Debtor Then Exit Function
+        Dim reply = Await New Tortenix.Xperios.DataProxy.DebtorProxy(UseMaster, False).DebtorLookupItemAsync(Me.Debtor)
+        If Not reply.Success Then
+            BaseViewModel.DisplayErrorMessage("Lookup Debtor", reply.ErrorContext, Nothing)
+            Exit Function
+        End If
+        Me.m_Debtor_DebtorLK = New LKDebtorViewModel With {.LKDebtorModel = reply.Model}
+        RaisePropertyChanged(NameOf(Debtor_DebtorLK))
+        LookupPopulated(NameOf(Debtor_DebtorLK))
     End Function
     ''' <summary>
     ''' The MaxLength of 30 is declared on the attribute only. Nothing in this getter trims or

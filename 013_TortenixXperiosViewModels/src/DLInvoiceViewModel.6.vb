@@ -26,7 +26,7 @@ Public Partial Class DLInvoiceViewModel
     ' RWMB-3869 property is now in ContactLedgerViewModel - Debtor_OutstandingBalance Property
 
     ' * Visibility override *
-    Public Overrides ReadOnly Property Debtor_OutstandingBalance_Visible As Boolean
+    Public ReadOnly Property Debtor_OutstandingBalance_Visible As Boolean
         Get
             ' Every _Visible property in this class uses the same precedence. An explicit user
             ' Hide or Show wins outright, and only Notspecified falls through to the default

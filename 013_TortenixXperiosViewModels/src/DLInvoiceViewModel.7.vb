@@ -178,10 +178,18 @@ Public Partial Class DLInvoiceViewModel
 
 #Region "LK PaymentSchedule"
     Public Overloads Async Function EnsurePaymentSchedule_PaymentScheduleLKLoadedAsync() As Task
-        ' With no schedule ID there is nothing to load, so this returns without calling the ID
-        ' overload.
-        If Me.PaymentSchedule_PaymentScheduleID Is Nothing = True Then Exit Function
-        Await Me.EnsurePaymentSchedule_PaymentScheduleLKLoadedAsync(Me.PaymentSchedule_PaymentScheduleID)
+        ' With no schedule ID there is nothing to load. A cached lookup whose ID matches is
+        ' reused; on failure the previous lookup stays.
+        If Me.PaymentSchedule Is Nothing Then Exit Function
+        If Me.m_PaymentSchedule_PaymentScheduleLK IsNot Nothing AndAlso Me.m_PaymentSchedule_PaymentScheduleLK.ID = Me.PaymentSchedule.Value Then Exit Function
+        Dim reply = Await New Tortenix.Xperios.DataProxy.PaymentScheduleProxy(UseMaster, False).PaymentScheduleLookupItemAsync(Me.PaymentSchedule.Value)
+        If Not reply.Success Then
+            BaseViewModel.DisplayErrorMessage("Lookup PaymentSchedule", reply.ErrorContext, Nothing)
+            Exit Function
+        End If
+        Me.m_PaymentSchedule_PaymentScheduleLK = New LKPaymentScheduleViewModel With {.LKPaymentScheduleModel = reply.Model}
+        RaisePropertyChanged(NameOf(PaymentSchedule_PaymentScheduleLK))
+        LookupPopulated(NameOf(PaymentSchedule_PaymentScheduleLK))
     End Function
 #End Region
 #Region "PaymentSchedule - Debtor"

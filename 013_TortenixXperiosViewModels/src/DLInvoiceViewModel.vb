@@ -227,7 +227,7 @@ Partial Public Class DLInvoiceViewModel
                     ' Without a user rule, Add mode hides the term until one is set and every
                     ' other mode shows it. This is why the setter raises AcademicYearTerm_Visible.
                     Select Case ViewMode
-                        Case Forms.FormMode.Add
+                        Case TortenixCoreEnums.ViewModeEnum.AddMode
                             If AcademicYearTerm Is Nothing Then
                                 Return False
                             Else
@@ -481,7 +481,7 @@ Partial Public Class DLInvoiceViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     ' Without a user rule, Add mode shows the export date only once one is set.
                     Select Case ViewMode
-                        Case Forms.FormMode.Add
+                        Case TortenixCoreEnums.ViewModeEnum.AddMode
                             If ExportedDate Is Nothing Then
                                 Return False
                             Else
@@ -559,7 +559,7 @@ Partial Public Class DLInvoiceViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case Forms.FormMode.Add
+                        Case TortenixCoreEnums.ViewModeEnum.AddMode
                             ' VB treats Nothing as equal to "" here, so in Add mode a heading that
                             ' is Nothing or empty stays hidden.
                             If InvoiceHeading = "" Then

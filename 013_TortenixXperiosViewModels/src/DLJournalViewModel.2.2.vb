@@ -227,7 +227,7 @@ Partial Public Class DLJournalViewModel
             '' table.name will be used to find fields in the Localisation section (AcademicYear_OpenPupilProgression_Label)
             If Tortenix.Core.ViewModels.Bootstrapper.IsDesignMode Then Return False
             ' No resolved lookup reads as False, the same as a stored False.
-            Return AcademicYear_AcademicYearLK?.OpenPupilProgression
+            Return AcademicYear_AcademicYearLK?.OpenProgression
 
         End Get
     End Property

@@ -182,7 +182,7 @@ Public Partial Class DLReceiptViewModel
             If Bootstrapper.IsDesignMode Then
                 Return Nothing
             Else
-                Return Me.AcademicYear_AcademicYearLK?.OpenPupilProgression
+                Return Me.AcademicYear_AcademicYearLK?.OpenProgression
             End If
         End Get
     End Property

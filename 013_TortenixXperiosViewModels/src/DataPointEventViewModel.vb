@@ -2648,7 +2648,7 @@ Partial Public Class DataPointEventViewModel
     End Function
 
     Public Async Function EnsureContactID_ContactLKLoadedAsync() As Task
-        Dim Loader = Await Me.ContactID_ContactLK?.EnsureItemLoadedAsync()
+        Dim Loader = Await Me.ContactID_ContactLK?.EnsureItemLoadedAsync(ContactID)
     End Function
 
 #End Region

@@ -606,7 +606,7 @@ Partial Public Class DataPointViewModel
                             ' For an edited record, the matching entry is found by DataPoint key
                             ' and its model is swapped in place. If no entry matches, nothing
                             ' changes.
-                            ViewModel = (From DataPoint In LKDataPointViewModelCollection.VMLK Where DataPoint.DataPoint = Me.DataPoint).FirstOrDefault
+                            ViewModel = (From DataPoint In LKDataPointViewModelCollection.VMLK Where DataPoint.ID = Me.DataPoint).FirstOrDefault
                             If ViewModel IsNot Nothing Then
                                 ViewModel.LKDataPointModel = Model
                             End If
@@ -617,7 +617,7 @@ Partial Public Class DataPointViewModel
         ElseIf ItemModel.WasDeleted Then
             Dim ViewModel As LKDataPointViewModel = Nothing
             If LKDataPointViewModelCollection IsNot Nothing Then
-                ViewModel = (From DataPoint In LKDataPointViewModelCollection.VMLK Where DataPoint.DataPoint = Me.DataPoint).FirstOrDefault
+                ViewModel = (From DataPoint In LKDataPointViewModelCollection.VMLK Where DataPoint.ID = Me.DataPoint).FirstOrDefault
                 Dim M = ViewModel.LKDataPointModel
                 LKDataPointViewModelCollection.VMLK.Remove(ViewModel)
                 ' Once the entry is removed, the current selection is cleared when the filtered

@@ -35,7 +35,7 @@ Partial Public Class DebtorViewModel
                     Else
                         If LKDebtorViewModelCollection IsNot Nothing AndAlso LKDebtorViewModelCollection.VMLK IsNot Nothing Then
                             ' Entries are matched on Debtor, and only the first match is updated.
-                            Dim VMLKFound = LKDebtorViewModelCollection.VMLK.Where(Function(vm) vm.Debtor = Me.Debtor).FirstOrDefault
+                            Dim VMLKFound = LKDebtorViewModelCollection.VMLK.Where(Function(vm) vm.ID = Me.Debtor).FirstOrDefault
                             If VMLKFound IsNot Nothing Then
                                 VMLKFound.LKDebtorModel = LKpm
                             End If
@@ -51,7 +51,7 @@ Partial Public Class DebtorViewModel
 
             Dim foundLKVM As LKDebtorViewModel = Nothing
             If LKDebtorViewModelCollection IsNot Nothing Then
-                foundLKVM = LKDebtorViewModelCollection.VMLK.Where(Function(vm) vm.Debtor = Me.Debtor).FirstOrDefault
+                foundLKVM = LKDebtorViewModelCollection.VMLK.Where(Function(vm) vm.ID = Me.Debtor).FirstOrDefault
                 If foundLKVM IsNot Nothing Then
                     Dim foundLKMo = foundLKVM.LKDebtorModel
                     LKDebtorViewModelCollection.VMLK.Remove(foundLKVM)

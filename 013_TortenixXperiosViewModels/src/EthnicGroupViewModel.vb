@@ -661,7 +661,7 @@ Partial Public Class EthnicGroupViewModel
                     ElseIf LKEthnicGroupViewModelCollection IsNot Nothing AndAlso LKEthnicGroupViewModelCollection.VMLK IsNot Nothing Then
                         ' A modified record is matched on EthnicGroup; when no entry matches,
                         ' the list is left as it is.
-                        Dim vmlk = LKEthnicGroupViewModelCollection.VMLK.Where(Function(s) s.EthnicGroup = EthnicGroup).FirstOrDefault
+                        Dim vmlk = LKEthnicGroupViewModelCollection.VMLK.Where(Function(s) s.ID = EthnicGroup).FirstOrDefault
                         If vmlk IsNot Nothing Then
                             vmlk.LKEthnicGroupModel = lkmodel
                         End If
@@ -674,7 +674,7 @@ Partial Public Class EthnicGroupViewModel
             ' reset: no current item when the filtered list is empty, otherwise index -1.
             Dim vmlk As LKEthnicGroupViewModel = Nothing
             If LKEthnicGroupViewModelCollection IsNot Nothing Then
-                vmlk = LKEthnicGroupViewModelCollection.VMLK.Where(Function(s) s.EthnicGroup = EthnicGroup).FirstOrDefault
+                vmlk = LKEthnicGroupViewModelCollection.VMLK.Where(Function(s) s.ID = EthnicGroup).FirstOrDefault
                 Dim lkmodel = vmlk.LKEthnicGroupModel
                 LKEthnicGroupViewModelCollection.VMLK.Remove(vmlk)
                 If LKEthnicGroupViewModelCollection.VMFilteredLK.Count = 0 Then
@@ -745,7 +745,7 @@ Partial Public Class EthnicGroupViewModel
             ' memory first, so it shows the new position even if the write fails.
             newmodel.MarkAsModified()
             ' now update the position
-            LKEthnicGroupViewModelCollection.VMFilteredLK.Where(Function(s) s.EthnicGroup = ID).FirstOrDefault.LKEthnicGroupModel.Position = NewPosition
+            LKEthnicGroupViewModelCollection.VMFilteredLK.Where(Function(s) s.ID = ID).FirstOrDefault.LKEthnicGroupModel.Position = NewPosition
 
             Return Await aProxy.UpdateEthnicGroupModelAsync(newmodel)
         End If

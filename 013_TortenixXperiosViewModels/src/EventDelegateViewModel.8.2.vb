@@ -298,7 +298,7 @@ Partial Public Class EventDelegateViewModel
                     ' without awaiting it and returns the current field at once, which may be
                     ' Nothing or the previous contact. Every such read starts another load
                     ' until the field matches Booker.
-                    Task.Run(Async Function() Await EnsureBooker_ContactLKLoadedAsync())
+                    Task.Run(Function() EnsureBooker_ContactLKLoadedAsync())
                 End If
             Else
                 ' A cleared Booker also drops the cached contact, so a later Booker value

@@ -20,7 +20,7 @@ Partial Public Class EventDelegateViewModelCollection
                     ' Every entry in VmList must be an EventDelegateViewModel, or this cast
                     ' throws. The scan is linear for each item: 200 entries and 50 returned items
                     ' can take up to 10,000 comparisons.
-                    If VmList.Any(Function(l) (CType(l, EventDelegateViewModel).ModelId) = ModelItem.EventDelegateId) Then
+                    If VmList.Any(Function(l) DirectCast(l, EventDelegateViewModel).EventDelegate = ModelItem.EventDelegate) Then
                         Continue For
                     End If
                 End If
@@ -41,7 +41,7 @@ Partial Public Class EventDelegateViewModelCollection
             If Not oServerResponse.Success Then Return oServerResponse.ToServerReplyContext
             For Each ModelItem In oServerResponse.ModelList
                 If Not ClearList Then
-                    If VmList.Any(Function(l) (CType(l, EventDelegateViewModel).ModelId) = ModelItem.EventDelegateId) Then
+                    If VmList.Any(Function(l) DirectCast(l, EventDelegateViewModel).EventDelegate = ModelItem.EventDelegate) Then
                         Continue For
                     End If
                 End If
@@ -61,7 +61,7 @@ Partial Public Class EventDelegateViewModelCollection
             If Not oServerResponse.Success Then Return oServerResponse.ToServerReplyContext
             For Each ModelItem In oServerResponse.ModelList
                 If Not ClearList Then
-                    If VmList.Any(Function(l) (CType(l, EventDelegateViewModel).ModelId) = ModelItem.EventDelegateId) Then
+                    If VmList.Any(Function(l) DirectCast(l, EventDelegateViewModel).EventDelegate = ModelItem.EventDelegate) Then
                         Continue For
                     End If
                 End If
@@ -81,7 +81,7 @@ Partial Public Class EventDelegateViewModelCollection
             If Not oServerResponse.Success Then Return oServerResponse.ToServerReplyContext
             For Each ModelItem In oServerResponse.ModelList
                 If Not ClearList Then
-                    If VmList.Any(Function(l) (CType(l, EventDelegateViewModel).ModelId) = ModelItem.EventDelegateId) Then
+                    If VmList.Any(Function(l) DirectCast(l, EventDelegateViewModel).EventDelegate = ModelItem.EventDelegate) Then
                         Continue For
                     End If
                 End If

@@ -20,7 +20,7 @@ Partial Public Class EventDelegateViewModelCollection
         If Not ClearList Then
           ' This check only runs when appending, and it matches the existing ID against
           ' EventDelegateID; with ClearList true no entry is skipped.
-          If VmList.Any(Function(x) x.ID = LKEventDelegate.EventDelegateID) Then Continue For
+          If VmList.Any(Function(x) x.ID = LKEventDelegate.EventDelegate) Then Continue For
         End If
 
         'If we want all the children at parent children at the same time, then we initialise the dataload here
@@ -48,7 +48,7 @@ Partial Public Class EventDelegateViewModelCollection
       For Each LKEventDelegate In Reply.ModelList
         'select Against the Existing Lines if there are any
         If Not ClearList Then
-          If VmList.Any(Function(x) x.ID = LKEventDelegate.EventDelegateID) Then Continue For
+          If VmList.Any(Function(x) x.ID = LKEventDelegate.EventDelegate) Then Continue For
         End If
 
         'If we want all the children at parent children at the same time, then we initialise the dataload here
@@ -72,7 +72,7 @@ Partial Public Class EventDelegateViewModelCollection
       For Each LKEventDelegate In Reply.ModelList
         'select Against the Existing Lines if there are any
         If Not ClearList Then
-          If VmList.Any(Function(x) x.ID = LKEventDelegate.EventDelegateID) Then Continue For
+          If VmList.Any(Function(x) x.ID = LKEventDelegate.EventDelegate) Then Continue For
         End If
 
         'If we want all the children at parent children at the same time, then we initialise the dataload here
@@ -96,7 +96,7 @@ Partial Public Class EventDelegateViewModelCollection
       For Each LKEventDelegate In Reply.ModelList
         'select Against the Existing Lines if there are any
         If Not ClearList Then
-          If VmList.Any(Function(x) x.ID = LKEventDelegate.EventDelegateID) Then Continue For
+          If VmList.Any(Function(x) x.ID = LKEventDelegate.EventDelegate) Then Continue For
         End If
 
         'If we want all the children at parent children at the same time, then we initialise the dataload here

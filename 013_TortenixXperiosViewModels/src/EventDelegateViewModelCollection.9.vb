@@ -34,7 +34,7 @@ Partial Public Class EventDelegateViewModelCollection
             For Each M In LookupReply.ModelList
 
                 '   Check if we should be ignoring this one.
-                If Not ClearList AndAlso Me.VmList.Any(Function(Item) Item.Identifier = M.GetID) Then Continue For
+                If Not ClearList AndAlso Me.VmList.Any(Function(Item) DirectCast(Item, EventDelegateViewModel).EventDelegate = M.EventDelegate) Then Continue For
 
                 '   Create the view model.
                 Dim ViewModel As New EventDelegateViewModel(Me, True, Nothing, New LKEventDelegateViewModel With {
@@ -77,7 +77,7 @@ Partial Public Class EventDelegateViewModelCollection
             For Each M In LookupReply.ModelList
 
                 '   Check if we should be ignoring this one.
-                If Not ClearList AndAlso Me.VmList.Any(Function(Item) Item.Identifier = M.GetID) Then Continue For
+                If Not ClearList AndAlso Me.VmList.Any(Function(Item) DirectCast(Item, EventDelegateViewModel).EventDelegate = M.EventDelegate) Then Continue For
 
                 '   Create the view model.
                 Dim ViewModel As New EventDelegateViewModel(Me, True, Nothing, New LKEventDelegateViewModel With {
@@ -120,7 +120,7 @@ Partial Public Class EventDelegateViewModelCollection
             For Each M In LookupReply.ModelList
 
                 '   Check if we should be ignoring this one.
-                If Not ClearList AndAlso Me.VmList.Any(Function(Item) Item.Identifier = M.GetID) Then Continue For
+                If Not ClearList AndAlso Me.VmList.Any(Function(Item) DirectCast(Item, EventDelegateViewModel).EventDelegate = M.EventDelegate) Then Continue For
 
                 '   Create the view model.
                 Dim ViewModel As New EventDelegateViewModel(Me, True, Nothing, New LKEventDelegateViewModel With {
@@ -164,7 +164,7 @@ Partial Public Class EventDelegateViewModelCollection
             For Each M In LookupReply.ModelList
 
                 '   Check if we should be ignoring this one.
-                If Not ClearList AndAlso Me.VmList.Any(Function(Item) Item.Identifier = M.GetID) Then Continue For
+                If Not ClearList AndAlso Me.VmList.Any(Function(Item) DirectCast(Item, EventDelegateViewModel).EventDelegate = M.EventDelegate) Then Continue For
 
                 '   Create the view model.
                 Dim ViewModel As New EventDelegateViewModel(Me, True, Nothing, New LKEventDelegateViewModel With {

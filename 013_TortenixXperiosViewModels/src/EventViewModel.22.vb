@@ -168,7 +168,7 @@ Partial Public Class EventViewModel
                                 If LKEventViewModelCollection.VMLK IsNot Nothing Then
                                     ' Entries are matched by EventID; if none matches, the list is
                                     ' left unchanged.
-                                    Dim LKEventViewModel As LKEventViewModel = LKEventViewModelCollection.VMLK.Where(Function(m) m.EventID = Me.EventID).FirstOrDefault
+                                    Dim LKEventViewModel As LKEventViewModel = LKEventViewModelCollection.VMLK.Where(Function(m) m.ID = Me.EventID).FirstOrDefault
 
                                     If LKEventViewModel IsNot Nothing Then
                                         LKEventViewModel.LKEventModel = LKEventModel
@@ -187,7 +187,7 @@ Partial Public Class EventViewModel
             If LKEventViewModelCollection IsNot Nothing Then
                 ' This branch expects VMLK to be set and to hold an entry for this EventID, as its
                 ' model is read straight after.
-                LKEventViewModel = LKEventViewModelCollection.VMLK.Where(Function(m) m.EventID = Me.EventID).FirstOrDefault
+                LKEventViewModel = LKEventViewModelCollection.VMLK.Where(Function(m) m.ID = Me.EventID).FirstOrDefault
                 Dim LKEventModel As LKEventModel = LKEventViewModel.LKEventModel
 
                 LKEventViewModelCollection.VMLK.Remove(LKEventViewModel)

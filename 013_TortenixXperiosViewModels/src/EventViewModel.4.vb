@@ -59,7 +59,7 @@ Partial Public Class EventViewModel
 					Return True
 				Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 					Select Case ViewMode
-						Case TortenixCoreEnums.FormViewModeEnum.SingleCard
+						Case TortenixCoreEnums.ViewModeEnum.SingleRecord
 							' In VB, comparing to "" is also True for Nothing, so both null and
 							' empty text hide the field in SingleCard mode.
 							If Instructions = "" Then Return False
@@ -135,7 +135,7 @@ Partial Public Class EventViewModel
 					Return True
 				Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 					Select Case ViewMode
-						Case TortenixCoreEnums.FormViewModeEnum.SingleCard
+						Case TortenixCoreEnums.ViewModeEnum.SingleRecord
 							' In SingleCard mode a zero cost is hidden, so a cost that is
 							' genuinely 0 is also hidden. The same holds for dates equal to the
 							' Date default.
@@ -254,7 +254,7 @@ Partial Public Class EventViewModel
 					Return True
 				Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 					Select Case ViewMode
-						Case TortenixCoreEnums.FormViewModeEnum.SingleCard
+						Case TortenixCoreEnums.ViewModeEnum.SingleRecord
 							If MinimumRequirements = "" Then Return False
 							Return True
 						Case Else
@@ -379,7 +379,7 @@ Partial Public Class EventViewModel
 					Return True
 				Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 					Select Case ViewMode
-						Case TortenixCoreEnums.FormViewModeEnum.SingleCard
+						Case TortenixCoreEnums.ViewModeEnum.SingleRecord
 							If OpenDate = Nothing Then Return False
 							Return True
 						Case Else
@@ -569,7 +569,7 @@ Partial Public Class EventViewModel
 					Return True
 				Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 					Select Case ViewMode
-						Case TortenixCoreEnums.FormViewModeEnum.SingleCard
+						Case TortenixCoreEnums.ViewModeEnum.SingleRecord
 							If PaymentDueBy = Nothing Then Return False
 							Return True
 						Case Else
@@ -672,7 +672,7 @@ Partial Public Class EventViewModel
 					Return True
 				Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 					Select Case ViewMode
-						Case TortenixCoreEnums.FormViewModeEnum.SingleCard
+						Case TortenixCoreEnums.ViewModeEnum.SingleRecord
 							If PrimaryTeacherID Is Nothing Then Return False
 							Return True
 						Case Else
@@ -730,7 +730,7 @@ Partial Public Class EventViewModel
 					Return True
 				Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 					Select Case ViewMode
-						Case TortenixCoreEnums.FormViewModeEnum.SingleCard
+						Case TortenixCoreEnums.ViewModeEnum.SingleRecord
 							If ReasonQuestion = "" Then Return False
 							Return True
 						Case Else

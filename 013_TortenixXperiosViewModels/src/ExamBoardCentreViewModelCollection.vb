@@ -117,7 +117,7 @@ Public Class ExamBoardCentreViewModelCollection
 
         Catch ex As Exception
             ' The exception is handled here and then rethrown, so callers still receive it.
-            HandleException(ex)
+            XperiosViewModel.LogError(ex, "GetLookupListAsync", "")
             Throw
         End Try
 
@@ -149,7 +149,7 @@ Public Class ExamBoardCentreViewModelCollection
             Return New ServerReplyContext
 
         Catch ex As Exception
-            HandleException(ex)
+            XperiosViewModel.LogError(ex, "GetLookupByExamBoardAsync", "")
             Throw
         End Try
 
@@ -181,7 +181,7 @@ Public Class ExamBoardCentreViewModelCollection
             Return SR
 
         Catch ex As Exception
-            HandleException(ex)
+            XperiosViewModel.LogError(ex, "GetItemAsync", "")
             Throw
         End Try
 
@@ -201,7 +201,7 @@ Public Class ExamBoardCentreViewModelCollection
             End Using
 
         Catch ex As Exception
-            HandleException(ex)
+            XperiosViewModel.LogError(ex, "GetListAsync", "")
             Throw
         End Try
 
@@ -223,7 +223,7 @@ Public Class ExamBoardCentreViewModelCollection
             Return SR
 
         Catch ex As Exception
-            HandleException(ex)
+            XperiosViewModel.LogError(ex, "GetItemsByExamBoardAsync", "")
             Throw
         End Try
     End Function
@@ -250,7 +250,7 @@ Public Class ExamBoardCentreViewModelCollection
             End If
 
         Catch ex As Exception
-            HandleException(ex)
+            XperiosViewModel.LogError(ex, "LoadListAsync", "")
             Throw
         End Try
 
@@ -279,7 +279,7 @@ Public Class ExamBoardCentreViewModelCollection
             Next
 
         Catch ex As Exception
-            HandleException(ex)
+            XperiosViewModel.LogError(ex, "LoadDependantListAsync", "")
             Throw
         End Try
 
@@ -397,7 +397,7 @@ Public Class ExamBoardCentreViewModelCollection
             Next
 
         Catch ex As Exception
-            HandleException(ex)
+            XperiosViewModel.LogError(ex, "UpdateListAsync", "")
             Throw
         End Try
 
@@ -417,7 +417,7 @@ Public Class ExamBoardCentreViewModelCollection
             Return Await Task.FromResult(True)
 
         Catch ex As Exception
-            HandleException(ex)
+            XperiosViewModel.LogError(ex, "LoadLookupsAsync", "")
             Throw
         End Try
 
@@ -450,7 +450,7 @@ Public Class ExamBoardCentreViewModelCollection
             Return Reply
 
         Catch ex As Exception
-            HandleException(ex)
+            XperiosViewModel.LogError(ex, "GetLookupItemAsync", "")
             Throw
         End Try
 

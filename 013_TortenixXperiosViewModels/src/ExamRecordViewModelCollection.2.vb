@@ -33,7 +33,7 @@ Partial Public Class ExamRecordViewModelCollection
                 ' LKExamRecordID. When ClearList is true this check does not run. Each record
                 ' scans the whole list, so 200 existing and 50 returned means up to 10,000
                 ' comparisons.
-                If (Not ClearList) AndAlso (Me.VmList.Any(Function(x) x.LKModelID = m.LKExamRecordID)) Then Continue For
+                If (Not ClearList) AndAlso (Me.VmList.Any(Function(x) x.ExamRecord = m.ExamRecord)) Then Continue For
 
                 ' Each record's data load is awaited before the next one starts, so records load
                 ' one at a time, in the order they were returned.
@@ -65,7 +65,7 @@ Partial Public Class ExamRecordViewModelCollection
             If Not lkmodels.Success Then Return lkmodels.ToServerReplyContext
 
             For Each m In lkmodels.ModelList
-                If (Not ClearList) AndAlso (Me.VmList.Any(Function(x) x.LKModelID = m.LKExamRecordID)) Then Continue For
+                If (Not ClearList) AndAlso (Me.VmList.Any(Function(x) x.ExamRecord = m.ExamRecord)) Then Continue For
 
                 Await (New ExamRecordViewModel(Me, True, Nothing, New LKExamRecordViewModel With {.LKExamRecordModel = m}, False)).InitialiseDataloadAsync
             Next
@@ -94,7 +94,7 @@ Partial Public Class ExamRecordViewModelCollection
             If Not lkmodels.Success Then Return lkmodels.ToServerReplyContext
 
             For Each m In lkmodels.ModelList
-                If (Not ClearList) AndAlso (Me.VmList.Any(Function(x) x.LKModelID = m.LKExamRecordID)) Then Continue For
+                If (Not ClearList) AndAlso (Me.VmList.Any(Function(x) x.ExamRecord = m.ExamRecord)) Then Continue For
 
                 Await (New ExamRecordViewModel(Me, True, Nothing, New LKExamRecordViewModel With {.LKExamRecordModel = m}, False)).InitialiseDataloadAsync
             Next
@@ -123,7 +123,7 @@ Partial Public Class ExamRecordViewModelCollection
             If Not lkmodels.Success Then Return lkmodels.ToServerReplyContext
 
             For Each m In lkmodels.ModelList
-                If (Not ClearList) AndAlso (Me.VmList.Any(Function(x) x.LKModelID = m.LKExamRecordID)) Then Continue For
+                If (Not ClearList) AndAlso (Me.VmList.Any(Function(x) x.ExamRecord = m.ExamRecord)) Then Continue For
 
                 Await (New ExamRecordViewModel(Me, True, Nothing, New LKExamRecordViewModel With {.LKExamRecordModel = m}, False)).InitialiseDataloadAsync
             Next

@@ -58,7 +58,7 @@ Partial Public Class ExamRecordViewModelCollection
         For Each item In ItemList
             ' Items are matched by ItemID, and the first match wins. Items missing from ItemList
             ' stay in VmList.
-            viewModel = Me.VmList.Where(Function(x) x.ItemID = item.ItemID).FirstOrDefault
+            viewModel = Me.VmList.Where(Function(x) x.ExamRecord = item.ExamRecord).FirstOrDefault
             If viewModel Is Nothing Then
                 viewModel = New ExamRecordViewModel(Me, True, item)
             Else

@@ -29,7 +29,7 @@ Partial Public Class ExamSessionApplicantViewModel
         ' These run whether or not ChangePropertyValue returned True, so assigning the current
         ' value still marks the item, the attached collection and this view model as modified and
         ' still calls PropertyModified.
-        Me.Item.MarkAsModified()
+        Me.ItemModel.MarkAsModified()
         ' ParentCollection is only touched when this item is attached.
         If Me.Attached Then Me.ParentCollection.Modified = True
         Modified = True
@@ -84,7 +84,7 @@ Partial Public Class ExamSessionApplicantViewModel
       If Me.ItemModel IsNot Nothing Then
         Dim oldvalue As Boolean = Me.ItemModel.TeacherGivenPermission
         If Me.ChangePropertyValue(Me.ItemModel.TeacherGivenPermission, value, "TeacherGivenPermission") Then RaisePropertyChanged("TeacherGivenPermission")
-        Me.Item.MarkAsModified()
+        Me.ItemModel.MarkAsModified()
         If Me.Attached Then Me.ParentCollection.Modified = True
         Modified = True
         PropertyModified("TeacherGivenPermission", oldvalue)
@@ -156,7 +156,7 @@ Partial Public Class ExamSessionApplicantViewModel
         ' As with Tags, a Nothing value is ignored and the item is marked modified even when the
         ' value is unchanged.
         If Me.ChangePropertyValue(Me.ItemModel.UnavailableDates, value, "UnavailableDates") Then RaisePropertyChanged("UnavailableDates")
-        Me.Item.MarkAsModified()
+        Me.ItemModel.MarkAsModified()
         If Me.Attached Then Me.ParentCollection.Modified = True
         Modified = True
         PropertyModified("UnavailableDates", oldvalue)
@@ -235,7 +235,7 @@ Partial Public Class ExamSessionApplicantViewModel
           ' ChangePropertyValue reports a change.
           RaisePropertyChanged("VATCode_VATCodeLK")
         End If
-        Me.Item.MarkAsModified()
+        Me.ItemModel.MarkAsModified()
         If Me.Attached Then Me.ParentCollection.Modified = True
         Modified = True
         PropertyModified("VATCode", oldvalue)
@@ -316,38 +316,48 @@ Partial Public Class ExamSessionApplicantViewModel
 
     Me.InitialiseViewModel()
   End Sub
-
   ''' <summary>
-  ''' Loads through the parent collection only when HasValidItem is False; otherwise it returns an
-  ''' empty reply without a server call. ItemModel must be set, since its ID is read.
+  ''' Loads the applicant's record when it is not held yet, as the other activity view models do.
   ''' </summary>
   Public Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
-    If Me.HasValidItem = False Then
-      Return Await Me.ParentCollection.GetItemAsync(Me.ItemModel.ExamSessionApplicant)
-    Else
-      Return New ServerReplyContext()
-    End If
+    If Me.ItemModel IsNot Nothing Then Return New ServerReplyContext()
+    Return Await GetItemAsync(ExamSessionApplicant)
   End Function
 
-  ''' <summary>
-  ''' ItemModel is reset before the parent collection fetches by ItemModel.ID; the mask is passed on
-  ''' unchanged and is 0 by default.
-  ''' </summary>
   Public Overrides Async Function GetItemAsync(Optional ByVal IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
-    Me.ItemModel.Reset()
-    Return Await Me.ParentCollection.GetItemAsync(Me.ItemModel.ExamSessionApplicant, IncludeDependantsMask)
+    Return Await GetItemAsync(ExamSessionApplicant, IncludeDependantsMask)
   End Function
 
   ''' <summary>
-  ''' Sets the ID, then uses the other overload, which resets ItemModel and fetches.
+  ''' A successful reply with no model becomes a not-found failure.
   ''' </summary>
   Public Overrides Async Function GetItemAsync(ByVal ID As System.Guid, Optional ByVal IncludeDependantsMask As Integer = 0) As System.Threading.Tasks.Task(Of Tortenix.Xperios.Core.ServerReplyContext)
-    Me.ItemModel.ExamSessionApplicant = ID
-    Return Await Me.GetItemAsync(IncludeDependantsMask)
+    Me.IncludeDependantsMask = IncludeDependantsMask
+    If Not Await UpdateRequiredAsync() Then
+      Return New ServerReplyContext()
+    End If
+    If ParentCollection Is Nothing Then
+      LookupsLoaded = Await LoadLookupsAsync()
+    End If
+    BeforeGetItem()
+    Dim applicantReply As ServerModelReplyContext(Of ExamSessionApplicantModel) = Await New ExamSessionApplicantProxy(UseMaster, False).GetExamSessionApplicantModelAsync(ID)
+    If applicantReply.Success Then
+      If applicantReply.Model Is Nothing Then
+        applicantReply.ResultInformation = ""
+        applicantReply.Success = False
+        applicantReply.ErrorContext = New ErrorContext(String.Format("ExamSessionApplicant with ID {0} not found", ID))
+        Return applicantReply.ToServerReplyContext()
+      End If
+      ItemModel = applicantReply.Model
+      Await LoadLinkedTablesAsync()
+      Await AfterGetItemAsync()
+      Modified = False
+    End If
+    Return applicantReply.ToServerReplyContext()
   End Function
 
   Protected Friend Async Function GetLinkedTablesAsync() As Task(Of ServerReplyContext)
-    Return Await MyBase.GetLinkedTablesAsync()
+    Return Await LoadLinkedTablesAsync()
   End Function
 
   ''' <summary>
@@ -359,15 +369,34 @@ Partial Public Class ExamSessionApplicantViewModel
   End Function
 
   ''' <summary>
-  ''' Saving goes through the parent collection with this item's model, so ParentCollection must be
-  ''' set.
+  ''' Each step runs only if the one before it succeeded. Modified is cleared and the lookup copy
+  ''' is refreshed only after the save and the after-update code both succeed.
   ''' </summary>
   Public Overrides Async Function SaveDataAsync() As Task(Of ServerReplyContext)
-    Return Await Me.ParentCollection.SaveDataAsync(Me.ItemModel)
+    Dim reply As ServerReplyContext = Await Me.BeforeUpdateUserCodeAsync()
+    If reply.Success Then
+      Dim proxy As New ExamSessionApplicantProxy(Me.UseMaster, False)
+      reply = Await proxy.UpdateExamSessionApplicantModelAsync(Me.ItemModel)
+      If reply.Success Then
+        reply = Await Me.AfterUpdateUserCodeAsync()
+      End If
+      If reply.Success Then
+        Me.Modified = False
+        Await Me.UpdateLKDataAsync(proxy)
+      End If
+    End If
+    Return reply
   End Function
 
+  ''' <summary>
+  ''' Pushes the saved applicant into the lookup store, or removes it from there.
+  ''' </summary>
   Public Async Function UpdateLKDataAsync(ExamSessionApplicantProxy As ExamSessionApplicantProxy) As Task
-    Await MyBase.UpdateLKDataAsync(ExamSessionApplicantProxy)
+    If Me.ItemModel.WasAddedOrModified() Then
+      Await ExamSessionApplicantProxy.UpdateExamSessionApplicantToSyncAsync(True, Me.ItemModel)
+    ElseIf Me.ItemModel.WasDeleted() Then
+      Await ExamSessionApplicantProxy.DeleteExamSessionApplicantToSyncAsync(True, ExamSessionApplicant)
+    End If
   End Function
 
   ''' <summary>
@@ -561,20 +590,15 @@ Partial Public Class ExamSessionApplicantViewModel
 #End Region
 #Region "Booker specific code"
   ''' <summary>
-  ''' Returns without loading when there is no booker lookup or its code has no value. Otherwise it
-  ''' loads the first Booker_ContactLK entry of the lookup view model by the booker's contact ID,
-  ''' and only when that entry has no valid item. It needs LKExamSessionApplicantViewModel and at
-  ''' least one Booker_ContactLK entry.
+  ''' Reads the booker's contact by key, as the other lookups do, when the held one is missing or
+  ''' belongs to another booker.
   ''' </summary>
   Public Async Function EnsureBooker_ContactLKLoadedAsync() As Task
-    Dim ContactLK As LKContactViewModel = Me.Booker_ContactLK
-    If ContactLK Is Nothing OrElse ContactLK.CodeHasValue = False Then
-      Return
+    If Not Booker.HasValue Then Exit Function
+    If Me.Booker_ContactLK Is Nothing OrElse Me.Booker_ContactLK.ID <> Booker.Value Then
+      Dim Reply = Await New ContactProxy(UseMaster).ContactLookupItemAsync(Booker.Value)
+      If Reply.Success Then Me.Booker_ContactLK = New LKContactViewModel With {.LKContactModel = Reply.Model}
     End If
-    If Me.LKExamSessionApplicantViewModel.Booker_ContactLK(0).HasValidItem = False Then
-      Await Me.LKExamSessionApplicantViewModel.Booker_ContactLK(0).GetItemAsync(ContactLK.CodeModel.ID)
-    End If
-
   End Function
 
   <VSEditor("tblContact", "ContactName", MaxLength:=100)>

@@ -27,7 +27,7 @@ Partial Public Class ExamSessionApplicantViewModelCollection
             For Each X In M.ModelList
 
                 'if already in list skip adding again
-                If Not ClearList AndAlso (VmList.Any(Function(Y) Y.LKExamSessionApplicantModel.ExamSessionApplicantID = X.ExamSessionApplicantID)) Then Continue For
+                If Not ClearList AndAlso (VmList.Any(Function(Y) DirectCast(Y, ExamSessionApplicantViewModel).ExamSessionApplicant = X.ExamSessionApplicant)) Then Continue For
 
                 'Create the item viewmodel
                 Dim I As New ExamSessionApplicantViewModel(Me, True, Nothing, New LKExamSessionApplicantViewModel() With {.LKExamSessionApplicantModel = X}, False) : Await I.InitialiseDataloadAsync
@@ -55,7 +55,7 @@ Partial Public Class ExamSessionApplicantViewModelCollection
             For Each X In M.ModelList
 
                 'if already in list skip adding again
-                If Not ClearList AndAlso (VmList.Any(Function(Y) Y.LKExamSessionApplicantModel.ExamSessionApplicantID = X.ExamSessionApplicantID)) Then Continue For
+                If Not ClearList AndAlso (VmList.Any(Function(Y) DirectCast(Y, ExamSessionApplicantViewModel).ExamSessionApplicant = X.ExamSessionApplicant)) Then Continue For
 
                 'Create the item viewmodel
                 Dim I As New ExamSessionApplicantViewModel(Me, True, Nothing, New LKExamSessionApplicantViewModel() With {.LKExamSessionApplicantModel = X}, False) : Await I.InitialiseDataloadAsync
@@ -82,7 +82,7 @@ Partial Public Class ExamSessionApplicantViewModelCollection
             For Each X In M.ModelList
 
                 'if already in list skip adding again
-                If Not ClearList AndAlso (VmList.Any(Function(Y) Y.LKExamSessionApplicantModel.ExamSessionApplicantID = X.ExamSessionApplicantID)) Then Continue For
+                If Not ClearList AndAlso (VmList.Any(Function(Y) DirectCast(Y, ExamSessionApplicantViewModel).ExamSessionApplicant = X.ExamSessionApplicant)) Then Continue For
 
                 'Create the item viewmodel
                 Dim I As New ExamSessionApplicantViewModel(Me, True, Nothing, New LKExamSessionApplicantViewModel() With {.LKExamSessionApplicantModel = X}, False) : Await I.InitialiseDataloadAsync
@@ -109,7 +109,7 @@ Partial Public Class ExamSessionApplicantViewModelCollection
             For Each X In M.ModelList
 
                 'if already in list skip adding again
-                If Not ClearList AndAlso (VmList.Any(Function(Y) Y.LKExamSessionApplicantModel.ExamSessionApplicantID = X.ExamSessionApplicantID)) Then Continue For
+                If Not ClearList AndAlso (VmList.Any(Function(Y) DirectCast(Y, ExamSessionApplicantViewModel).ExamSessionApplicant = X.ExamSessionApplicant)) Then Continue For
 
                 'Create the item viewmodel
                 Dim I As New ExamSessionApplicantViewModel(Me, True, Nothing, New LKExamSessionApplicantViewModel() With {.LKExamSessionApplicantModel = X}, False) : Await I.InitialiseDataloadAsync

@@ -24,7 +24,7 @@ Partial Public Class ExamSessionApplicantViewModelCollection
             ' Lookups load only after the list is in place, and only when this collection is not
             ' acting as a dependency of another view model. LookupsLoaded holds the result of that
             ' load.
-            Me.LookupsLoaded = Await DirectCast(Me, ExamSessionApplicantViewModelCollectionBase).LoadLookupsAsync()
+            Me.LookupsLoaded = Await Me.LoadLookupsAsync()
 
         End If
         ' The caller gets the server reply as well as the loaded collection.
@@ -46,7 +46,7 @@ Partial Public Class ExamSessionApplicantViewModelCollection
 
         If Me.IsDependancyViewModel = False Then
 
-            Me.LookupsLoaded = Await DirectCast(Me, ExamSessionApplicantViewModelCollectionBase).LoadLookupsAsync()
+            Me.LookupsLoaded = Await Me.LoadLookupsAsync()
 
         End If
         Return SLRC
@@ -67,7 +67,7 @@ Partial Public Class ExamSessionApplicantViewModelCollection
 
         If Me.IsDependancyViewModel = False Then
 
-            Me.LookupsLoaded = Await DirectCast(Me, ExamSessionApplicantViewModelCollectionBase).LoadLookupsAsync()
+            Me.LookupsLoaded = Await Me.LoadLookupsAsync()
 
         End If
         Return SLRC
@@ -88,7 +88,7 @@ Partial Public Class ExamSessionApplicantViewModelCollection
 
         If Me.IsDependancyViewModel = False Then
 
-            Me.LookupsLoaded = Await DirectCast(Me, ExamSessionApplicantViewModelCollectionBase).LoadLookupsAsync()
+            Me.LookupsLoaded = Await Me.LoadLookupsAsync()
 
         End If
         Return SLRC

@@ -9,26 +9,6 @@ Partial Public Class ExamSessionApplicantViewModelCollection
 
   'Quick load functions
 
-  Public Overrides Async Function UpdateListAsync(Optional ObjectStateAction As ObjectStateActionEnum = ObjectStateActionEnum.LeaveAll) As Task(Of ServerReplyContext)
-
-    'Update of VM's must load their data ignoring CurrentVM, We want every item to be udated
-    For Each oVM In VmList
-
-      Dim oItemProxy As New ExamSessionApplicantProxy(UseMaster)
-
-      Dim oReplyContext = Await oItemProxy.ExamSessionApplicantLookupItemAsync(oVM.LKModel.ID)
-      CheckAndSetNewCurrentAsync(oVM, oReplyContext.Model.ID)
-      ' Keep the old model when the lookup fails, so a failed refresh leaves stale data rather
-      ' than no data.
-      If oReplyContext.Success Then oVM.LKModel = oReplyContext.Model
-      ' The state is reset whether or not the lookup succeeded.
-      oVM.HasChanges = False
-      oVM.ObjectState = ObjectStateEnum.Unmodified
-
-    Next
-
-  End Function
-
   Public Async Function GetLookupItemAsync(ID As Guid) As Task(Of ServerObjectReplyContext(Of ExamSessionApplicantViewModel))
 
     Dim mReturnReply As New ServerObjectReplyContext(Of ExamSessionApplicantViewModel)
@@ -95,7 +75,7 @@ Partial Public Class ExamSessionApplicantViewModelCollection
       For Each oModel In oReplyContext.ModelList
         ' When appending, skip applicants already listed so the same ID is not loaded twice. After
         ' a clear the list starts empty, so the check is only needed when ClearList is False.
-        If Not ClearList Then If VmList.Any(Function(x As IPupilActivityViewModel) x.LKModel.ID = oModel.ID) Then Continue For
+        If Not ClearList Then If VmList.Any(Function(x) DirectCast(x, ExamSessionApplicantViewModel).ExamSessionApplicant = oModel.ExamSessionApplicant) Then Continue For
 
         Dim oVM As New ExamSessionApplicantViewModel(Me, True, Nothing,
                                   New LKExamSessionApplicantViewModel With {.LKExamSessionApplicantModel = oModel}, False)

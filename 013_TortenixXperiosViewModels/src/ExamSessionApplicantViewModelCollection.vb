@@ -583,13 +583,13 @@ Partial Public Class ExamSessionApplicantViewModelCollection
             ' rows are added.
             If ReplyContext.Success = False Then Return ReplyContext.ToServerReplyContext
 
-            ' When ClearList is False, rows already in the list (matched by Model_Equals) are
+            ' When ClearList is False, rows already in the list (matched by ExamSessionApplicant) are
             ' skipped, so repeated calls merge without duplicates. Each row's data load is awaited
             ' before the next starts, so rows load one at a time in the order the server returned
             ' them.
             For Each model In ReplyContext.ModelList
                 'check already have the model
-                If ClearList = False AndAlso Me.VmList.Any(Function(x) x.Model_Equals(model)) = True Then Continue For
+                If ClearList = False AndAlso Me.VmList.Any(Function(x) DirectCast(x, ExamSessionApplicantViewModel).ExamSessionApplicant = model.ExamSessionApplicant) = True Then Continue For
 
                 'Add model to vm
                 Await New ExamSessionApplicantViewModel(Me, True, Nothing, New LKExamSessionApplicantViewModel With {.LKExamSessionApplicantModel = model}, False).InitialiseDataloadAsync
@@ -622,7 +622,7 @@ Partial Public Class ExamSessionApplicantViewModelCollection
 
             For Each model In ReplyContext.ModelList
                 'check already have the model
-                If ClearList = False AndAlso Me.VmList.Any(Function(x) x.Model_Equals(model)) = True Then Continue For
+                If ClearList = False AndAlso Me.VmList.Any(Function(x) DirectCast(x, ExamSessionApplicantViewModel).ExamSessionApplicant = model.ExamSessionApplicant) = True Then Continue For
 
                 'Add model to vm
                 Await New ExamSessionApplicantViewModel(Me, True, Nothing, New LKExamSessionApplicantViewModel With {.LKExamSessionApplicantModel = model}, False).InitialiseDataloadAsync

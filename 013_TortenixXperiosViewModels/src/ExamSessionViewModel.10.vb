@@ -639,7 +639,7 @@ Partial Public Class ExamSessionViewModel
       ' ordered by description.
       Return (From x In Me.ExamSessionGradeViewModelCollection.AvailableExamBoardGradeLK
               Where Not (From y In Me.ExamSessionGradeViewModelCollection.VmFilteredList
-                         Where y.ExamBoardGrade = x.ExamBoardGrade).Any AndAlso x.ExamBoard = Me.ExamBoard
+                         Where y.ExamBoardGrade = x.ID).Any AndAlso x.ExamBoard = Me.ExamBoard
               Order By x.ExamBoardGradeDsc).ToList    'J21798 Use VM filtered list
     End Get
   End Property

@@ -140,7 +140,7 @@ Partial Public Class ExamSessionViewModel
                             Await LKExamSessionViewModelCollection.SetCurrentLKViewModelAsync(vmLk)
                         End If
                     ElseIf LKExamSessionViewModelCollection IsNot Nothing AndAlso LKExamSessionViewModelCollection.VMLK IsNot Nothing Then
-                        Dim vmLk As LKExamSessionViewModel = LKExamSessionViewModelCollection.VMLK.Where(Function(k) k.ExamSession = Me.ExamSession).FirstOrDefault()
+                        Dim vmLk As LKExamSessionViewModel = LKExamSessionViewModelCollection.VMLK.Where(Function(k) k.ID = Me.ExamSession).FirstOrDefault()
                         If vmLk IsNot Nothing Then
                             vmLk.LKExamSessionModel = lkm.Model
                         End If
@@ -155,7 +155,7 @@ Partial Public Class ExamSessionViewModel
 
             Dim deletedVmLk As LKExamSessionViewModel = Nothing
             If LKExamSessionViewModelCollection IsNot Nothing Then
-                deletedVmLk = LKExamSessionViewModelCollection.VMLK.Where(Function(k) k.ExamSession = Me.ExamSession).FirstOrDefault()
+                deletedVmLk = LKExamSessionViewModelCollection.VMLK.Where(Function(k) k.ID = Me.ExamSession).FirstOrDefault()
 
                 Dim lkItemModel As LKExamSessionModel = deletedVmLk.LKExamSessionModel()
 

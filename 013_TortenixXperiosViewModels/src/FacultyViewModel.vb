@@ -511,7 +511,7 @@ Public Class FacultyViewModel
                         If LKFacultyViewModelCollection IsNot Nothing AndAlso LKFacultyViewModelCollection.VMLK IsNot Nothing Then
                             ' Entries are matched on Faculty; when none matches, the list is left
                             ' unchanged.
-                            Dim V = LKFacultyViewModelCollection.VMLK.Where(Function(l) l.Faculty = Me.Faculty).FirstOrDefault
+                            Dim V = LKFacultyViewModelCollection.VMLK.Where(Function(l) l.ID = Me.Faculty).FirstOrDefault
                             If V IsNot Nothing Then
                                 V.LKFacultyModel = LKModel
                             End If
@@ -526,7 +526,7 @@ Public Class FacultyViewModel
             Dim LK As LKFacultyViewModel = Nothing
 
             If LKFacultyViewModelCollection IsNot Nothing Then
-                LK = LKFacultyViewModelCollection.VMLK.Where(Function(l) l.Faculty = Me.Faculty).FirstOrDefault
+                LK = LKFacultyViewModelCollection.VMLK.Where(Function(l) l.ID = Me.Faculty).FirstOrDefault
                 Dim LKModel = LK.LKFacultyModel
                 LKFacultyViewModelCollection.VMLK.Remove(LK)
                 ' If the filtered list is empty after removal, the current entry is cleared;

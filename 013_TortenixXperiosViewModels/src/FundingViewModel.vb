@@ -431,7 +431,7 @@ Public Class FundingViewModel
                         End If
                     Else
                         If LKFundingViewModelCollection IsNot Nothing AndAlso LKFundingViewModelCollection.VMLK IsNot Nothing
-                            Dim LK As LKFundingViewModel = LKFundingViewModelCollection.VMLK.Where(Function(NDV) NDV.Funding = Me.Funding).FirstOrDefault
+                            Dim LK As LKFundingViewModel = LKFundingViewModelCollection.VMLK.Where(Function(NDV) NDV.ID = Me.Funding).FirstOrDefault
                             If LK IsNot Nothing
                                 LK.LKFundingModel = LKItemModel
                             End If
@@ -442,7 +442,7 @@ Public Class FundingViewModel
         Else If ItemModel.WasDeleted
             Dim RemovedLK As LKFundingViewModel = Nothing
             If LKFundingViewModelCollection IsNot Nothing
-                RemovedLK=LKFundingViewModelCollection.VMLK.Where(Function (NDV) NDV.Funding = Me.Funding).FirstOrDefault
+                RemovedLK=LKFundingViewModelCollection.VMLK.Where(Function (NDV) NDV.ID = Me.Funding).FirstOrDefault
                 Dim ND=RemovedLK.LKFundingModel
                 LKFundingViewModelCollection.VMLK.Remove(RemovedLK)
                 ' Once the filtered list is empty, the current item is cleared. Otherwise only the

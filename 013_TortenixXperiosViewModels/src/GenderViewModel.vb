@@ -649,7 +649,7 @@ Public Class GenderViewModel
                             End If
                         Else
                             If LKGenderViewModelCollection IsNot Nothing AndAlso LKGenderViewModelCollection.VMLK IsNot Nothing Then
-                                Dim _LKViewModel As LKGenderViewModel = (From x In LKGenderViewModelCollection.VMLK Where x.Gender = Gender).FirstOrDefault
+                                Dim _LKViewModel As LKGenderViewModel = (From x In LKGenderViewModelCollection.VMLK Where x.ID = Gender).FirstOrDefault
                                 If _LKViewModel IsNot Nothing Then
                                     _LKViewModel.LKGenderModel = _lkModel
                                 End If
@@ -663,7 +663,7 @@ Public Class GenderViewModel
             'Find lookup viewmodel for the deleted model
             Dim _LKViewModel As LKGenderViewModel = Nothing
             If LKGenderViewModelCollection IsNot Nothing Then
-                _LKViewModel = (From x In LKGenderViewModelCollection.VMLK Where x.Gender = Gender).FirstOrDefault
+                _LKViewModel = (From x In LKGenderViewModelCollection.VMLK Where x.ID = Gender).FirstOrDefault
                 ' The lookup model is read before its entry is removed from VMLK.
                 Dim _lkModel As LKGenderModel = _LKViewModel.LKGenderModel
                 LKGenderViewModelCollection.VMLK.Remove(_LKViewModel)

@@ -222,7 +222,7 @@ Partial Public Class GroupMemberViewModel
                 If m_Term4InvoiceLineID_DLInvoiceLineLK Is Nothing OrElse m_Term4InvoiceLineID_DLInvoiceLineLK.ID <> Term4InvoiceLineID Then
                     ' This task is not awaited, so the getter returns before the load finishes. An
                     ' exception from the load does not reach the caller of this getter.
-                    Task.Run(Async Function() Await EnsureTerm4InvoiceLineID_DLInvoiceLineLKLoadedAsync())
+                    Task.Run(Function() EnsureTerm4InvoiceLineID_DLInvoiceLineLKLoadedAsync())
                 End If
             Else
                 ' Clearing the cache when the ID is removed means an old line is never returned

@@ -428,7 +428,7 @@ Partial Public Class GroupMemberViewModel
                     ' The load is started without being awaited, so this getter returns the
                     ' current cached value at once, which may still be Nothing or belong to an
                     ' earlier ID. The loaded record only shows up on a later read.
-                    Task.Run(Async Function() Await Me.EnsureProgressedFrom_GroupMemberLKLoadedAsync())
+                    Task.Run(Function() Me.EnsureProgressedFrom_GroupMemberLKLoadedAsync())
                 End If
             Else
                 ' Clearing here means a record from an earlier ProgressedFrom is never returned

@@ -91,7 +91,7 @@ Partial Public Class GroupViewModel
                             ' Entries are matched by GroupID, and only the first match is
                             ' refreshed.
                             Dim FoundLKVM = LKGroupViewModelCollection.VMLK.Where(Function(i)
-                                                                                      Return i.GroupID = Me.GroupID
+                                                                                      Return i.ID = Me.GroupID
                                                                                   End Function).FirstOrDefault
 
                             If Not FoundLKVM Is Nothing Then
@@ -111,7 +111,7 @@ Partial Public Class GroupViewModel
             ' delete is awaited, so the list changes whatever the server then replies.
             If Not LKGroupViewModelCollection Is Nothing Then
                 DeletedLKGroupVM = LKGroupViewModelCollection.VMLK.Where(Function(i)
-                                                                             Return i.GroupID = Me.GroupID
+                                                                             Return i.ID = Me.GroupID
                                                                          End Function).FirstOrDefault
 
                 Dim LKGroupModel = DeletedLKGroupVM.LKGroupModel

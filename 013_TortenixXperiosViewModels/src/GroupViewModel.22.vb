@@ -193,7 +193,7 @@ Partial Public Class GroupViewModel
                 ' This is fire-and-forget on the thread pool. The setter returns before the
                 ' refresh finishes, the refresh does not run on the caller's thread, and any
                 ' exception from it is not observed here.
-                Task.Run(Async Function() Await ActivityTabIndexChangedAsync())
+                Task.Run(Function() ActivityTabIndexChangedAsync())
             End If
         End Set
     End Property

@@ -1546,7 +1546,7 @@ Partial Public Class IssueEventAttachmentViewModel
     Public Async Function EnsureIssueEventID_IssueEventLKLoadedAsync() As Task
         ' Get the linked table views model (view model is pre populated, from method calling this that has the correct object loaded)
 
-        Dim LKData = Await IssueEventID_IssueEventLK.EnsureItemLoadedAsync()
+        Dim LKData = Await IssueEventID_IssueEventLK.EnsureItemLoadedAsync(IssueEventID)
     End Function
 
     Private m_AttachmentURL As String = ""

@@ -3761,9 +3761,6 @@ Partial Public Class IssueEventViewModel
 
     End Function
 
-    Private Async Function EnsureIssueID_IssueLKLoadedAsync_Doubles() As Task
-        Await EnsureIssueID_IssueLKLoadedAsync()
-    End Function
 
 #End Region
 

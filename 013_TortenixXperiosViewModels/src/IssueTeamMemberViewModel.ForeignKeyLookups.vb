@@ -30,4 +30,15 @@ Partial Public Class IssueTeamMemberViewModel
         End Set
     End Property
 
+
+    Public ReadOnly Property UserID_DisplayName As String
+        Get
+            If Bootstrapper.IsDesignMode Then
+                Return "(DisplayName)"
+            End If
+
+            Return UserID_UserLK?.DisplayName
+        End Get
+    End Property
+
 End Class

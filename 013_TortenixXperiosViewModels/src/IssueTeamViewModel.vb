@@ -856,7 +856,7 @@ Public Class IssueTeamViewModel
                 '
                 Me.LKViewModel = New LKIssueTeamViewModel With
                 {
-                    .LKIssueTeamModel = Await IssueTeamLKReplyContext.ToModelAsync()
+                    .LKIssueTeamModel = IssueTeamLKReplyContext.Model
                 }
                 ' Lookups load only once, because LoadLookupsAsync checks LookupsLoaded.
                 Await Me.LoadLookupsAsync()

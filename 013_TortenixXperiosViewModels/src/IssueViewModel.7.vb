@@ -273,10 +273,10 @@ Partial Public Class IssueViewModel
 
                     ' These Returns leave the property directly, so ret is returned only on
                     ' the override path.
-                    Case TortenixCoreEnums.FederatedEnum.None
+                    Case CustomerModel.FederatedEnum.None
                         Return "None"
 
-                    Case TortenixCoreEnums.FederatedEnum.MyGovScot
+                    Case CustomerModel.FederatedEnum.MyGovScot
                         Return "MyGovScot"
 
                     ' An unrecognised Federated number formats as "" rather than as the
@@ -312,7 +312,7 @@ Partial Public Class IssueViewModel
                         Case TortenixCoreEnums.FormViewModeEnum.ListMode
                             ' In list mode the None member counts as empty and hides the
                             ' field. Any other number, recognised or not, is shown.
-                            If CustomerID_Federated = TortenixCoreEnums.FederatedEnum.None Then Return False Else Return True
+                            If CustomerID_Federated = CustomerModel.FederatedEnum.None Then Return False Else Return True
                         Case Else
                             Return True
                     End Select
@@ -379,19 +379,19 @@ Partial Public Class IssueViewModel
             ' And AnnualCommitment". A value with none of these bits set gives "".
             If Not (UserGetFormattedValue("CustomerID_CustomerType", ret)) Then
 
-                If (Me.CustomerID_CustomerType And TortenixCoreEnums.CustomerTypeEnum.Invoiced) <> 0 Then
+                If (Me.CustomerID_CustomerType And CustomerModel.CustomerTypeEnum.Invoiced) <> 0 Then
                     ' The separator is added only once text is already present, so a single
                     ' flag gives its text alone with no leading " And ".
                     If ret <> "" Then ret += " And "
                     ret += "Invoiced"
                 End If
 
-                If (Me.CustomerID_CustomerType And TortenixCoreEnums.CustomerTypeEnum.PayAsYouGo) <> 0 Then
+                If (Me.CustomerID_CustomerType And CustomerModel.CustomerTypeEnum.PayAsYouGo) <> 0 Then
                     If ret <> "" Then ret += " And "
                     ret += "Pay as You Go"
                 End If
 
-                If (Me.CustomerID_CustomerType And TortenixCoreEnums.CustomerTypeEnum.AnnualCommitment) <> 0 Then
+                If (Me.CustomerID_CustomerType And CustomerModel.CustomerTypeEnum.AnnualCommitment) <> 0 Then
                     If ret <> "" Then ret += " And "
                     ret += "AnnualCommitment"
                 End If

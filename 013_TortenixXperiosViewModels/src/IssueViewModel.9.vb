@@ -39,6 +39,11 @@ Partial Public Class IssueViewModel
 #End Region
 
 #Region "Lookups"
+    ''' <summary>
+    ''' The reason given in the edit panel; ConfirmEdit writes it into the history event.
+    ''' </summary>
+    Public Property EditReason As String = ""
+
     Public Property SelectedIssueClassificationLK As LKIssueClassificationViewModel
         Get
             Return m_SelectedIssueClassificationLK

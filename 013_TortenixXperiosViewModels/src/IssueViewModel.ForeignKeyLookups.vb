@@ -152,4 +152,54 @@ Partial Public Class IssueViewModel
         End Set
     End Property
 
+    Public ReadOnly Property AllocatedToContactID_DisplayName As String
+        Get
+            If Bootstrapper.IsDesignMode Then
+                Return "(DisplayName)"
+            End If
+
+            Return AllocatedToContactID_ContactLK?.DisplayName
+        End Get
+    End Property
+
+    Public ReadOnly Property IssueArea_DisplayName As String
+        Get
+            If Bootstrapper.IsDesignMode Then
+                Return "(DisplayName)"
+            End If
+
+            Return IssueArea_IssueAreaLK?.DisplayName
+        End Get
+    End Property
+
+    Public ReadOnly Property IssueClassification_DisplayName As String
+        Get
+            If Bootstrapper.IsDesignMode Then
+                Return "(DisplayName)"
+            End If
+
+            Return IssueClassification_IssueClassificationLK?.DisplayName
+        End Get
+    End Property
+
+    Public ReadOnly Property IssueSeverity_DisplayName As String
+        Get
+            If Bootstrapper.IsDesignMode Then
+                Return "(DisplayName)"
+            End If
+
+            Return IssueSeverity_IssueSeverityLK?.DisplayName
+        End Get
+    End Property
+
+    Public ReadOnly Property IssueTeam_DisplayName As String
+        Get
+            If Bootstrapper.IsDesignMode Then
+                Return "(DisplayName)"
+            End If
+
+            Return IssueTeam_IssueTeamLK?.DisplayName
+        End Get
+    End Property
+
 End Class

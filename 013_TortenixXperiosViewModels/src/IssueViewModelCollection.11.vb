@@ -31,7 +31,7 @@ Partial Public Class IssueViewModelCollection
                 End If
                 ' Raised after each assignment so the bound list and its display name refresh.
                 Me.RaisePropertyChanged(NameOf(AvailableIssueAreaLK))
-                Me.RaisePropertyChanged(NameOf(IssueArea_DisplayName))
+                Me.RaisePropertyChanged("IssueArea_DisplayName")
 
                 Dim IssueClassificationReply = Await (New IssueClassificationProxy(UseMaster, False)).IssueClassificationLookupAsync("")
                 Dim IssueClassificationLKList As New List(Of LKIssueClassificationViewModel)
@@ -44,7 +44,7 @@ Partial Public Class IssueViewModelCollection
                     Me.IssueClassificationLK = New List(Of LKIssueClassificationViewModel)
                 End If
                 Me.RaisePropertyChanged(NameOf(AvailableIssueClassificationLK))
-                Me.RaisePropertyChanged(NameOf(IssueClassification_DisplayName))
+                Me.RaisePropertyChanged("IssueClassification_DisplayName")
 
                 Dim IssueSeverityReply = Await (New IssueSeverityProxy(UseMaster, False)).IssueSeverityLookupAsync("")
                 Dim IssueSeverityLKList As New List(Of LKIssueSeverityViewModel)
@@ -57,7 +57,7 @@ Partial Public Class IssueViewModelCollection
                     Me.IssueSeverityLK = New List(Of LKIssueSeverityViewModel)
                 End If
                 Me.RaisePropertyChanged(NameOf(AvailableIssueSeverityLK))
-                Me.RaisePropertyChanged(NameOf(IssueSeverity_DisplayName))
+                Me.RaisePropertyChanged("IssueSeverity_DisplayName")
 
                 Dim IssueTeamReply = Await (New IssueTeamProxy(UseMaster, False)).IssueTeamLookupAsync("")
                 Dim IssueTeamLKList As New List(Of LKIssueTeamViewModel)
@@ -70,7 +70,7 @@ Partial Public Class IssueViewModelCollection
                     Me.IssueTeamLK = New List(Of LKIssueTeamViewModel)
                 End If
                 Me.RaisePropertyChanged(NameOf(AvailableIssueTeamLK))
-                Me.RaisePropertyChanged(NameOf(IssueTeam_DisplayName))
+                Me.RaisePropertyChanged("IssueTeam_DisplayName")
             End If
 
             Me.LookupsLoaded = True
@@ -92,7 +92,7 @@ Partial Public Class IssueViewModelCollection
             'Load Customer list
             Using ContactProxy As New ContactProxy()
                 ' The filter is built from the integer value of ASSISTANCE_CUSTOMER.
-                Dim ContactCustomerReply = Await ContactProxy.ContactLookupAsync($"ContactCategory & {CInt(TortenixEnums.ContactCategory.ASSISTANCE_CUSTOMER).ToString} > 1")
+                Dim ContactCustomerReply = Await ContactProxy.ContactLookupAsync($"ContactCategory & {CInt(ContactModel.ContactCategoryEnum.XperiosCustomer).ToString} > 1")
                 If ContactCustomerReply.Success Then
                     ' CType fails at run time if ModelList is not a List(Of LKContactModel).
                     CustomerList = CType(ContactCustomerReply.ModelList, List(Of LKContactModel))
@@ -120,9 +120,9 @@ Partial Public Class IssueViewModelCollection
                         ' The list is replaced rather than appended, so a reload does not
                         ' duplicate members. Teams with no members get an empty list.
                         IssueTeamViewModel.LKIssueTeamMemberViewModelList = New List(Of LKIssueTeamMemberViewModel)
-                        ' Members are matched on IssueTeamVID. A member whose team is not in
+                        ' Members are matched on IssueTeam. A member whose team is not in
                         ' the lookup is dropped.
-                        For Each LKIssueTeamMemberModel In IssueTeamMemberReply.ModelList.Where(Function(lk) lk.IssueTeamVID = IssueTeamViewModel.VID)
+                        For Each LKIssueTeamMemberModel In IssueTeamMemberReply.ModelList.Where(Function(lk) lk.IssueTeam = IssueTeamViewModel.ID)
                             IssueTeamViewModel.LKIssueTeamMemberViewModelList.Add(New LKIssueTeamMemberViewModel With {.LKIssueTeamMemberModel = LKIssueTeamMemberModel})
                         Next
                     Next
@@ -134,6 +134,16 @@ Partial Public Class IssueViewModelCollection
         Await LoadLookupCurrentItemsAsync()
 
         Return Await GetLookupDisplaynames()
+    End Function
+
+    ''' <summary>
+    ''' Refreshes each issue's lookup display names once the lookups and items are loaded.
+    ''' </summary>
+    Private Async Function GetLookupDisplaynames() As Task(Of ServerReplyContext)
+        For Each vm In VmList
+            vm.RefreshPropertyValues()
+        Next
+        Return New ServerReplyContext
     End Function
 #End Region
 

@@ -71,7 +71,7 @@ Partial Public Class IssueViewModelCollection
           ' per minute. For example, with the last notice at 10:00:00, a refresh at 10:00:45
           ' stays silent and one at 10:01:01 sends.
           If Date.Now > Me.LastNotificationSent.AddMinutes(1) Then
-            If Me.OperationMode = OperationModeEnum.Xperios_Mode Then
+            If Me.OperationMode = TortenixEnums.AssistanceOperationModeEnum.AssistanceRequired Then
               XperiosViewModel.ConsoleViewModel.AddNotification(TortenixCoreEnums.NotificationTypeEnum.Message_Notification, $"You have {CurCount} updated Xperios Support Issue(s)", "", Nothing)
             Else
               XperiosViewModel.ConsoleViewModel.AddNotification(TortenixCoreEnums.NotificationTypeEnum.Message_Notification, $"You have {CurCount} updated Customer Support Issue(s)", "", Nothing)
@@ -154,7 +154,7 @@ Partial Public Class IssueViewModelCollection
             AndAlso Me.InView = False _
             AndAlso XperiosViewModel.CurrentUserModel.UserID <> Guid.Parse("FFFFFFFF-FFFF-FFFF-FFFF-FFFFFFFFFFFF") Then
       If Date.Now > Me.LastNotificationSent.AddMinutes(1) Then
-        If Me.OperationMode = OperationModeEnum.Xperios_Mode Then
+        If Me.OperationMode = TortenixEnums.AssistanceOperationModeEnum.AssistanceRequired Then
           XperiosViewModel.ConsoleViewModel.AddNotification(TortenixCoreEnums.NotificationTypeEnum.Message_Notification, "You have updated Xperios Support Issue(s)", "", Nothing)
         Else
           XperiosViewModel.ConsoleViewModel.AddNotification(TortenixCoreEnums.NotificationTypeEnum.Message_Notification, "You have updated Customer Support Issue(s)", "", Nothing)

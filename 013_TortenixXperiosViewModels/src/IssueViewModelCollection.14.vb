@@ -19,10 +19,10 @@ Partial Public Class IssueViewModelCollection
         UserByCategoryList = New Dictionary(Of String, SeriesViewModel)
         NoRatingsMessageVisible = True
         Dim UniqueNames = (From m In VmList Select m.RaisedByName).Distinct
-        Dim UniqueNos = (From m In VmList Select m.RaisedById).Distinct
+        Dim UniqueNos = (From m In VmList Select m.RaisedByZendevioID).Distinct
         Dim UniqueNamesWithGuid As New List(Of KeyValuePair(Of String, Guid))
 
-        ' In this mode, person names come from a contact lookup by RaisedById instead of
+        ' In this mode, person names come from a contact lookup by RaisedByZendevioID instead of
         ' RaisedByName.
         Dim IsTempStatisticsViewModel As Boolean = XperiosViewModel.CurrentCustomerModel.CustomerNo = 100001 AndAlso OperationMode = TortenixEnums.AssistanceOperationModeEnum.AssistanceManager
         ' VmList must hold at least one issue, as ElementAt(0) throws on an empty list. The
@@ -80,7 +80,7 @@ Partial Public Class IssueViewModelCollection
             If IsTempStatisticsViewModel Then
                 ' If the lookup for this id failed or the id was null, the default pair gives
                 ' Nothing as the name.
-                personname = (From m In UniqueNamesWithGuid Where m.Value = item.RaisedById).FirstOrDefault.Key
+                personname = (From m In UniqueNamesWithGuid Where m.Value = item.RaisedByZendevioID).FirstOrDefault.Key
                 CountItem = (From m In NoOfIssuesByUser Where m.Label = personname).FirstOrDefault
             End If
 
@@ -237,6 +237,33 @@ Partial Public Class IssueViewModelCollection
         End If
         ' A failed load still sets the flag, so later calls do not retry.
         KnownIssuesLoaded = True
+    End Function
+
+    ' The option pages and the custom date range call these to (re)load what each page shows.
+    Private Async Function RefreshServiceHealth() As Task
+        Await LoadKnownIssuesAsync()
+    End Function
+
+    Private Async Function RefreshServiceStatistics() As Task
+        Await CalculatedStatisticsAsync()
+    End Function
+
+    Private Async Function GetStarted_Refresh() As Task
+        Await LoadLibraryAsync()
+    End Function
+
+    Private Async Function IssueDetailRefresh(IssueID As Guid) As Task
+        Dim IssueVM As IssueViewModel = VmList.Where(Function(m) m.IssueID = IssueID).FirstOrDefault
+        If IssueVM IsNot Nothing Then Await IssueVM.LoadIssueEventsAsync()
+    End Function
+
+    Private Async Function RunCustomDateRange() As Task
+        Await CalculatedStatisticsAsync()
+    End Function
+
+    Private Async Function RunRemoveCustomDateRange() As Task
+        StatisticsCalculated = False
+        Await CalculatedStatisticsAsync()
     End Function
 
     Private Async Function LoadLibraryAsync() As Task

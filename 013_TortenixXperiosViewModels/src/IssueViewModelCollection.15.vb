@@ -42,6 +42,38 @@ Partial Public Class IssueViewModelCollection
     Me.QuerySolutionsList = SolutionsReply.ObjectList
     Return New CommandReplyContext(True)
   End Function
+
+  ''' <summary>
+  ''' Saves the new issue from the wizard, then its detail as the first event with the wizard's
+  ''' attachments, in the same order as CreateEventAsync.
+  ''' </summary>
+  Private Async Function CreateIssueAsync() As Task
+    Dim NewIssue As IssueModel = New IssueModel With {.IssueSummary = IssueSummary, .CustomerID = XperiosViewModel.CurrentCustomerModel.CustomerID,
+                                                      .IssueArea = SelectedLKIssueAreaViewModel.ID, .IssueSeverity = SelectedLKIssueSeverityViewModel.ID,
+                                                      .RaisedByZendevioID = XperiosViewModel.CurrentUserModel.ContactModel.ZendevioContactID, .RaisedByName = $"{XperiosViewModel.CurrentUserModel.ContactModel.FirstName} {XperiosViewModel.CurrentUserModel.ContactModel.LastName}"}
+    Dim NewIssueVM As IssueViewModel = New IssueViewModel(Me, True, NewIssue, Nothing, False)
+    NewIssueVM.UseMaster = UseMaster
+    Dim SaveReply = Await NewIssueVM.SaveDataAsync
+    If Not SaveReply.Success Then
+      DisplayErrorMessage("Save Issue", SaveReply.ErrorContext, True, Nothing)
+      Return
+    End If
+
+    Await NewIssueVM.LoadIssueEventsAsync()
+    Dim FirstEvent As IssueEventModel = New IssueEventModel With {.IssueID = NewIssue.IssueID, .EventType = "U", .IssueEventDateTime = DateTime.Now, .IssueEventDetail = $"{IssueDetail}{vbNewLine}{vbNewLine}{ProductVersion}",
+                                                                  .RaisedByZendevioID = NewIssue.RaisedByZendevioID, .RaisedByName = NewIssue.RaisedByName, .IssueEventID = Guid.NewGuid()}
+    Dim EventVM As IssueEventViewModel = New IssueEventViewModel(NewIssueVM.IssueEventViewModelCollection, True, FirstEvent, Nothing, False)
+    NewIssueVM.IssueEventViewModelCollection.UseMaster = (OperationMode = TortenixEnums.AssistanceOperationModeEnum.AssistanceRequired)
+    Dim result = Await NewIssueVM.IssueEventViewModelCollection.UpdateListAsync(ObjectStateActionEnum.SaveDataAndUpdateListItem)
+    If Not result.Success Then
+      DisplayErrorMessage("Save Issue Event", result.ErrorContext, True, Nothing)
+      Return
+    End If
+    Await CreateEventAttachmentsAsync(EventVM, UploadFileList, PasteList)
+    Me.Modified = False
+    Me.RefreshCollectionList()
+    Me.CalculateTileStatistics()
+  End Function
 #End Region
 
 #Region "Methods to Raise a new Event against an Issue"

@@ -16,6 +16,7 @@ Partial Public Class IssueViewModelCollection
         AssistanceManager = 2
     End Enum
     Enum SelectedOptionEnum
+        NotSet = -1
         SupportOptions = 0
         NewIssue = 1
         AllIssues = 2

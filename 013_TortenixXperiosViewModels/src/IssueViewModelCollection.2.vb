@@ -413,6 +413,26 @@ Partial Public Class IssueViewModelCollection
     End Property
 
     ''' <summary>
+    ''' Built on first read from the loaded teams and their members, in the way
+    ''' IssueClassificationList is built.
+    ''' </summary>
+    Public ReadOnly Property AllocatedToList As List(Of AllocatedToMember)
+        Get
+            If m_AllocatedToList Is Nothing Then
+                m_AllocatedToList = New List(Of AllocatedToMember)
+                For Each Team In AvailableIssueTeamLK
+                    m_AllocatedToList.Add(New AllocatedToMember With {.DisplayName = Team.IssueTeamDsc, .MemberID = Team.ID, .Individual = False})
+                    If Team.LKIssueTeamMemberViewModelList Is Nothing Then Continue For
+                    For Each Member In Team.LKIssueTeamMemberViewModelList
+                        m_AllocatedToList.Add(New AllocatedToMember With {.DisplayName = $"{Member.LKIssueTeamMemberModel.FirstName} {Member.LKIssueTeamMemberModel.LastName}", .MemberID = Member.UserID, .Individual = True})
+                    Next
+                Next
+            End If
+            Return m_AllocatedToList
+        End Get
+    End Property
+
+    ''' <summary>
     ''' Changing the search text alone does not refresh the list.
     ''' </summary>
     Public Property IssueNoSearch As String

@@ -601,10 +601,10 @@ Partial Public Class IssueViewModelCollection
             If ChangePropertyValue(m_ClassificationFilter_Checked, value) Then
                 RaisePropertyChanged("ClassificationFilter_Checked")
                 If SelectedIssueClassificationLK Is Nothing Then
-                    ' The default is the first entry whose IssueClassificationKey is empty.
+                    ' The default is the "Not Classified" entry, whose ID is empty.
                     ' FirstOrDefault gives Nothing when there is no such entry, and the filter
                     ' then refreshes with no classification selected.
-                    SelectedIssueClassificationLK = Me.IssueClassificationList.Where(Function(a) a.IssueClassificationKey = "").FirstOrDefault
+                    SelectedIssueClassificationLK = Me.IssueClassificationList.Where(Function(a) a.ID = Guid.Empty).FirstOrDefault
                 End If
                 RefreshCollectionList(SetCurrentRecordEnum.None)
             End If

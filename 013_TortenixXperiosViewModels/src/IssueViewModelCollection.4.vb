@@ -542,7 +542,7 @@ Partial Public Class IssueViewModelCollection
             ' The command is built on first read and cached. Later reads return the same
             ' instance.
             If m_EventCommandCommand Is Nothing Then
-                Dim itm As ICommandFactory = Resolve(GetType(ICommandFactory))
+                Dim itm As ICommandFactory = Bootstrapper.Resolve(GetType(ICommandFactory))
                 m_EventCommandCommand = itm.CreateCommandInstance(AddressOf EventCommandCommandExecute, AddressOf EventCommandCommandCanExecute)
 
             End If
@@ -563,7 +563,7 @@ Partial Public Class IssueViewModelCollection
                 ' Only image and file clipboard contents are accepted for a new event.
                 ' Anything else shows the error message and leaves NewEventPasteList
                 ' unchanged.
-                Dim cli = PlatformHelper.ClipboardGet
+                Dim cli = Bootstrapper.PlatformHelper.ClipboardGet
                 Select Case cli.ClipboardObjectType
                     Case ClipboardContent.ClipboardObjectTypeEnum.Image, ClipboardContent.ClipboardObjectTypeEnum.File
                         NewEventPasteList.Add(cli)

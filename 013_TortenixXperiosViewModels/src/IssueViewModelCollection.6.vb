@@ -30,17 +30,17 @@ Partial Public Class IssueViewModelCollection
 			End If
 
 			For Each iModel As LKIssueModel In SRC.ModelList
-				' When merging, any item that HasModel already matches is skipped, so repeated
+				' When merging, any item whose ID already matches is skipped, so repeated
 				' calls add no duplicates. Each check scans the whole list.
 				If Not ClearList Then
-					If Me.VmList.Any(Function(vm) vm.HasModel = iModel) Then
+					If Me.VmList.Any(Function(vm) vm.ID = iModel.ID) Then
 						Continue For
 					End If
 				End If
 				' Items are initialised one at a time, in server order.
 				Await New IssueViewModel(
 					ParentCollection:=Me,
-					IsPrecached:=True,
+					Attach:=True, ItemModel:=Nothing,
 					LkViewModel:=New LKIssueViewModel() With {.LKIssueModel = iModel}
 				).InitialiseDataloadAsync()
 
@@ -77,13 +77,13 @@ Partial Public Class IssueViewModelCollection
 
 			For Each iModel As LKIssueModel In SRC.ModelList
 				If Not ClearList Then
-					If Me.VmList.Any(Function(vm) vm.HasModel = iModel) Then
+					If Me.VmList.Any(Function(vm) vm.ID = iModel.ID) Then
 						Continue For
 					End If
 				End If
 				Await New IssueViewModel(
 					ParentCollection:=Me,
-					IsPrecached:=True,
+					Attach:=True, ItemModel:=Nothing,
 					LkViewModel:=New LKIssueViewModel() With {.LKIssueModel = iModel}
 				).InitialiseDataloadAsync()
 
@@ -119,13 +119,13 @@ Partial Public Class IssueViewModelCollection
 
 			For Each iModel As LKIssueModel In SRC.ModelList
 				If Not ClearList Then
-					If Me.VmList.Any(Function(vm) vm.HasModel = iModel) Then
+					If Me.VmList.Any(Function(vm) vm.ID = iModel.ID) Then
 						Continue For
 					End If
 				End If
 				Await New IssueViewModel(
 					ParentCollection:=Me,
-					IsPrecached:=True,
+					Attach:=True, ItemModel:=Nothing,
 					LkViewModel:=New LKIssueViewModel() With {.LKIssueModel = iModel}
 				).InitialiseDataloadAsync()
 
@@ -161,13 +161,13 @@ Partial Public Class IssueViewModelCollection
 
 			For Each iModel As LKIssueModel In SRC.ModelList
 				If Not ClearList Then
-					If Me.VmList.Any(Function(vm) vm.HasModel = iModel) Then
+					If Me.VmList.Any(Function(vm) vm.ID = iModel.ID) Then
 						Continue For
 					End If
 				End If
 				Await New IssueViewModel(
 					ParentCollection:=Me,
-					IsPrecached:=True,
+					Attach:=True, ItemModel:=Nothing,
 					LkViewModel:=New LKIssueViewModel() With {.LKIssueModel = iModel}
 				).InitialiseDataloadAsync()
 

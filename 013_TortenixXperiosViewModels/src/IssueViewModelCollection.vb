@@ -21,6 +21,7 @@ Partial Public Class IssueViewModelCollection
     Private ClearStatusFilter As Boolean = True
 
     Private m_AllocatedToList As List(Of IssueViewModelCollection.AllocatedToMember)
+    Private _LKIssueKnownViewModelList As New List(Of LKIssueKnownViewModel)
     Private m_NoOfIssuesAssigned As Integer
     Private m_NoAwaitingSoftwareRelease As Integer
     Private m_NoOfIssuesWithUserUnread As Integer

@@ -2646,7 +2646,7 @@ Public Class LKContactViewModel
             ' stored, usually Nothing. The load starts only when the contact has a
             ' ZendevioContactID and ZendevioLoaded is still False. When the load finishes, the
             ' setter raises the change events, and bindings then read the property again.
-            If ZendevioContactID.HasValue = True AndAlso ZendevioLoaded = False Then Task.Run(Async Function() Await Me.GetZendevioDetailsAsync())
+            If ZendevioContactID.HasValue = True AndAlso ZendevioLoaded = False Then Task.Run(Function() Me.GetZendevioDetailsAsync())
             Return m_ZendevioContactModel
         End Get
         Set(value As ZendevioContactModel)

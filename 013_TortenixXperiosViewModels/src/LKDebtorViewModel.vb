@@ -2250,7 +2250,7 @@ Partial Public Class LKDebtorViewModel
             If ZendevioContactID IsNot Nothing AndAlso ZendevioLoaded = False Then
                 ' The task is started and not awaited. Callers and bindings see the current value
                 ' now and pick up the loaded one through PropertyChanged.
-                Task.Run(Async Function() Await GetZendevioDetailsAsync())
+                Task.Run(Function() GetZendevioDetailsAsync())
             End If
             Return m_ZendevioContactModel
         End Get

@@ -464,7 +464,7 @@ Public Class LearningDurationViewModel
                             If LKLearningDurationViewModelCollection IsNot Nothing Then
                                 If LKLearningDurationViewModelCollection.VMLK Is Nothing Then
                                 Else
-                                    Dim CurVM As LKLearningDurationViewModel = LKLearningDurationViewModelCollection.VMLK.Where(Function(x) x.LearningDuration = LearningDuration).FirstOrDefault
+                                    Dim CurVM As LKLearningDurationViewModel = LKLearningDurationViewModelCollection.VMLK.Where(Function(x) x.ID = LearningDuration).FirstOrDefault
                                     If CurVM Is Nothing Then
                                     Else
                                         CurVM.LKLearningDurationModel = LKLearningDurationModel
@@ -479,7 +479,7 @@ Public Class LearningDurationViewModel
             Dim DeletedLKLearningDurationVM As LKLearningDurationViewModel = Nothing
             Dim DeletedLKLearningDurationModel As LKLearningDurationModel = Nothing
             If LKLearningDurationViewModelCollection IsNot Nothing Then
-                DeletedLKLearningDurationVM = LKLearningDurationViewModelCollection.VMLK.Where(Function(x) x.LearningDuration = LearningDuration).FirstOrDefault
+                DeletedLKLearningDurationVM = LKLearningDurationViewModelCollection.VMLK.Where(Function(x) x.ID = LearningDuration).FirstOrDefault
                 DeletedLKLearningDurationModel = DeletedLKLearningDurationVM.LKLearningDurationModel
                 LKLearningDurationViewModelCollection.VMLK.Remove(DeletedLKLearningDurationVM)
                 ' After removal, an empty filtered list clears the current entry. Otherwise

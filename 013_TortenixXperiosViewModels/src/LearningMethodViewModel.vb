@@ -450,7 +450,7 @@ ExitProc:
             End If
           Else
             If Not LKLearningMethodViewModelCollection Is Nothing AndAlso Not LKLearningMethodViewModelCollection.VMLK Is Nothing Then
-              Dim VMlk As LKLearningMethodViewModel = LKLearningMethodViewModelCollection.VMLK.Where(Function(p) p.LearningMethod = LearningMethod).FirstOrDefault
+              Dim VMlk As LKLearningMethodViewModel = LKLearningMethodViewModelCollection.VMLK.Where(Function(p) p.ID = LearningMethod).FirstOrDefault
 
               If Not VMlk Is Nothing Then
                 VMlk.LKLearningMethodModel = LKM
@@ -463,7 +463,7 @@ ExitProc:
       Dim VMlk As LKLearningMethodViewModel = Nothing
 
       If Not LKLearningMethodViewModelCollection Is Nothing Then
-        VMlk = LKLearningMethodViewModelCollection.VMLK.Where(Function(p) p.LearningMethod = LearningMethod).FirstOrDefault
+        VMlk = LKLearningMethodViewModelCollection.VMLK.Where(Function(p) p.ID = LearningMethod).FirstOrDefault
         If Not VMlk Is Nothing Then
           LKLearningMethodViewModelCollection.VMLK.Remove(VMlk)
 

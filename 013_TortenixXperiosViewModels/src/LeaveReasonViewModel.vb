@@ -704,7 +704,7 @@ Public Class LeaveReasonViewModel
                     Else
                         If LKLeaveReasonViewModelCollection IsNot Nothing AndAlso LKLeaveReasonViewModelCollection.VMLK IsNot Nothing Then
                             Dim IVM As LKLeaveReasonViewModel =
-                                LKLeaveReasonViewModelCollection.VMLK.Where(Function(x) x.LeaveReason = LeaveReason).FirstOrDefault()
+                                LKLeaveReasonViewModelCollection.VMLK.Where(Function(x) x.ID = LeaveReason).FirstOrDefault()
                             If IVM IsNot Nothing Then IVM.LKLeaveReasonModel = NewLKLeaveReasonModel
                         End If
                     End If
@@ -715,7 +715,7 @@ Public Class LeaveReasonViewModel
             ' is then empty, the current item is cleared. Otherwise the selection is reset to -1.
             Dim VM As LKLeaveReasonViewModel = Nothing
             If LKLeaveReasonViewModelCollection IsNot Nothing Then
-                VM = LKLeaveReasonViewModelCollection.VMLK.Where(Function(x) x.LeaveReason = LeaveReason).FirstOrDefault()
+                VM = LKLeaveReasonViewModelCollection.VMLK.Where(Function(x) x.ID = LeaveReason).FirstOrDefault()
                 Dim LKLeaveReasonModel As LKLeaveReasonModel = VM.LKLeaveReasonModel
                 LKLeaveReasonViewModelCollection.VMLK.Remove(VM)
                 If LKLeaveReasonViewModelCollection.VMFilteredLK.Count() = 0 Then

@@ -1002,7 +1002,7 @@ Public Class LeaveRequestInfoViewModel
                         If LKLeaveRequestInfoViewModelCollection Is Nothing OrElse LKLeaveRequestInfoViewModelCollection.VMLK Is Nothing Then Exit Function
                         ' FirstOrDefault, so if the list holds duplicate IDs only the first entry
                         ' is updated.
-                        Dim tmpLKViewModel As LKLeaveRequestInfoViewModel = LKLeaveRequestInfoViewModelCollection.VMLK.Where(Function(t) t.LeaveRequestInfoID = LeaveRequestInfoID).FirstOrDefault
+                        Dim tmpLKViewModel As LKLeaveRequestInfoViewModel = LKLeaveRequestInfoViewModelCollection.VMLK.Where(Function(t) t.ID = LeaveRequestInfoID).FirstOrDefault
                         If tmpLKViewModel Is Nothing Then Exit Function
                         tmpLKViewModel.LKLeaveRequestInfoModel = LeaveRequestInfoTempModel
                     End If
@@ -1014,7 +1014,7 @@ Public Class LeaveRequestInfoViewModel
             ' at the end runs whether or not a collection was passed.
             Dim LKLeaveRequestInfoViewModel As LKLeaveRequestInfoViewModel = Nothing
             If LKLeaveRequestInfoViewModelCollection IsNot Nothing Then
-                LKLeaveRequestInfoViewModel = LKLeaveRequestInfoViewModelCollection.VMLK.Where(Function(t) t.LeaveRequestInfoID = LeaveRequestInfoID).FirstOrDefault
+                LKLeaveRequestInfoViewModel = LKLeaveRequestInfoViewModelCollection.VMLK.Where(Function(t) t.ID = LeaveRequestInfoID).FirstOrDefault
                 Dim LeaveRequestInfoModel As LKLeaveRequestInfoModel = LKLeaveRequestInfoViewModel.LKLeaveRequestInfoModel
                 LKLeaveRequestInfoViewModelCollection.VMLK.Remove(LKLeaveRequestInfoViewModel)
 

@@ -48,4 +48,11 @@ Partial Public Class NoteOfInterestViewModel
         End Set
     End Property
 
+    Public Async Function EnsureContactID_ContactLKLoadedAsync() As Task
+        If ContactID_ContactLK Is Nothing OrElse ContactID_ContactLK.ID <> ContactID Then
+            Dim Reply = Await New DataProxy.ContactProxy(Me.UseMaster).ContactLookupItemAsync(ContactID)
+            If Reply.Success Then ContactID_ContactLK = New LKContactViewModel With {.LKContactModel = Reply.Model}
+        End If
+    End Function
+
 End Class

@@ -233,7 +233,7 @@ Public Class NoteOfInterestViewModelCollection
                 Task.Run(Async Function() As Task
                              ' ClearList is True here, so picking another area replaces the
                              ' list instead of appending to it.
-                             Dim Result = Await GetItemsByNoteOfInterestAreaAsync(value.NoteOfInterestArea, True)
+                             Dim Result = Await GetItemsByNoteOfInterestAreaAsync(value.ID, True)
                          End Function)
             End If
 

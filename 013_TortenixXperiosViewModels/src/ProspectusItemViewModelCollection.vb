@@ -941,14 +941,17 @@ Partial Public Class ProspectusItemViewModelCollection
   End Property
 
   ''' <summary>
-  ''' Read-only from outside. The backing field starts as True.
+  ''' Set from the prospectus header's Assignable. The backing field starts as True.
   ''' </summary>
   Private m_Assignable As Boolean = True
 
-  Public ReadOnly Property Assignable As Boolean
+  Public Property Assignable As Boolean
     Get
       Return Me.m_Assignable
     End Get
+    Set(value As Boolean)
+      Me.m_Assignable = value
+    End Set
   End Property
 
   ''' <summary>

@@ -21,16 +21,6 @@ Partial Public Class StudyViewModel
         Return Await Me.RefreshItemCostsFromStudyMembersAsync()
     End Function
 
-    Public Overrides Async Function SetDefaultsAsync() As Task(Of Boolean)
-
-        Dim replycontext = Await Me.SchoolTerm_AcademicYear.InitialiseLookupAsync
-        ' The code is "S", then TermNo, then AcademicYearNo padded to two digits. For example,
-        ' term 2 and year 5 give "S205", and term 2 and year 24 give "S224".
-        Me.StudyCode = "S" & Me.TermNo & IIf(AcademicYearNo < 10, "0", "") & Me.AcademicYearNo
-
-        Return True
-    End Function
-
 #End Region
 #Region "IBaseCardViewModel"
     ''' <summary>
@@ -66,6 +56,20 @@ Partial Public Class StudyViewModel
         ' Member checks run only after every card-level check has passed. Each check returns only
         ' the first error found.
         Return Await Me.OKToSaveStudyMembersAsync()
+    End Function
+
+    ''' <summary>
+    ''' Runs each loaded member's own save check and returns the first failure. Members not
+    ''' loaded yet are not checked.
+    ''' </summary>
+    Private Async Function OKToSaveStudyMembersAsync() As Task(Of ServerReplyContext)
+        If StudyMemberViewModelCollection IsNot Nothing Then
+            For Each Member As StudyMemberViewModel In StudyMemberViewModelCollection.VmList
+                Dim Reply As ServerReplyContext = Await Member.OKToSaveAsync()
+                If Not Reply.Success Then Return Reply
+            Next
+        End If
+        Return New ServerReplyContext
     End Function
 
 #End Region

@@ -232,6 +232,10 @@ Public Class ServiceTypeModel
         ResourcesRequired = ResourceHireServiceTypeCategory
         ActivitiesToAssign = ResourceHireServiceTypeCategory
         Tuition = TuitionApplicantServiceTypeCategory
+        ' The contact card's name for its tuition lessons, and the audition card's applicant list.
+        Lessons = TuitionApplicantServiceTypeCategory
+        Contact = TuitionApplicantServiceTypeCategory
+        AuditionApplicant = AuditionServiceTypeCategory
     End Enum
 
     ''' <summary>

@@ -47,7 +47,10 @@ Public Class TeacherContract_SelectTeacherContractsByTeacherModel
     Public Property ContractDocumentUploaded As Date? = Nothing
 
     <DataMember()> _
-    Public Property NeedsSigning As Integer = 0
+    Public Property NeedsSigning As Integer? = 0
+
+    <DataMember()> _
+    Public Property NoOfWeeks As Integer = 0
 
     ''' <summary>
     ''' This list is created with the instance, so it starts empty rather than Nothing.

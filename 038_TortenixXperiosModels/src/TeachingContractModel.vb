@@ -34,6 +34,7 @@ Public Class TeachingContractModel
         <Description("Salaried")> Salaried = 1
         <Description("Sub Contract")> SubContract = 2
         Pay_Claim = Claims
+        Hours = Salaried
     End Enum
 
     Public Class ContractSigningFrequencyEnum

@@ -61,4 +61,5 @@ Public Class TuitionApplicant_SelectWaitingListByTeacherModel
 	<DataMember> Public Property DebtorStatus As String = ""
 	<DataMember> Public Property ProgressedFrom As System.Nullable(Of Guid) = Nothing
 	<DataMember> Public Property PreviousAcademicYear As System.Nullable(Of Guid) = Nothing
+	<DataMember> Public Property ApplicationType As String = ""
 End Class

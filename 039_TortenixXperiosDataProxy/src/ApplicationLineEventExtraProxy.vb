@@ -48,6 +48,12 @@ Public Class ApplicationLineEventExtraProxy
         Return mr
     End Function
 
+    Public Async Function GetApplicationLineEventExtraModelListByApplicationLineAsync(ApplicationLine As Guid) As Task(Of ServerModelListReplyContext(Of ApplicationLineEventExtraModel))
+        Dim querystr = $"ApplicationLine={ApplicationLine}"
+        Dim mr = Await Me.GetModelListAsync(Of ApplicationLineEventExtraModel)("ApplicationLineEventExtra/GetApplicationLineEventExtraModelListByApplicationLine", querystr).ConfigureAwait(False)
+        Return mr
+    End Function
+
     Public Async Function UpdateApplicationLineEventExtraModelAsync(ApplicationLineEventExtraModel As ApplicationLineEventExtraModel) As Task(Of ServerReplyContext)
         Dim sm = Await Me.UpdateModelAsync("ApplicationLineEventExtra", ApplicationLineEventExtraModel).ConfigureAwait(False)
         ' On failure the model keeps its changes, so it can be saved again.

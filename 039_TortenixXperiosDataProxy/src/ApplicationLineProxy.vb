@@ -58,6 +58,25 @@ Public Class ApplicationLineProxy
 
     End Function
 
+    Public Async Function GetApplicationLineModelListByContact2IDAsync(ByVal Contact2ID As Guid, ByVal ApplicationLineDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ApplicationLineModel))
+
+        ' Create parameter string
+        Dim Parameters As String = $"Contact2ID={Contact2ID}&ApplicationLineDependantsMask={ApplicationLineDependantsMask}"
+
+        ' Return model list from the server based on url, parameters and decryption 
+        Return Await GetModelListAsync(Of ApplicationLineModel)("ApplicationLine/GetApplicationLineModelListByContact2ID", Parameters).ConfigureAwait(False)
+
+    End Function
+
+    Public Async Function GetApplicationLineModelListByInvoiceLineTransIDAsync(ByVal InvoiceLineTransID As Guid, ByVal ApplicationLineDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ApplicationLineModel))
+
+        ' Create parameter string
+        Dim Parameters As String = $"InvoiceLineTransID={InvoiceLineTransID}&ApplicationLineDependantsMask={ApplicationLineDependantsMask}"
+
+        ' Return model list from the server based on url, parameters and decryption 
+        Return Await GetModelListAsync(Of ApplicationLineModel)("ApplicationLine/GetApplicationLineModelListByInvoiceLineTransID", Parameters).ConfigureAwait(False)
+
+    End Function
     Public Async Function GetApplicationLineModelListByExamCentreAsync(ByVal ExamCentre As Guid, ByVal ApplicationLineDependantsMask As Integer) As Task(Of ServerModelListReplyContext(Of ApplicationLineModel))
 
         ' Create parameter string

@@ -104,7 +104,7 @@ Public Class IssueEventAttachmentViewModelCollection
         End Get
     End Property
 
-    Private Property OperationMode As OperationModeEnum
+    Private Property OperationMode As TortenixEnums.OperationModeEnum
 
     Private Property UseMasterDatabase As Boolean
 
@@ -122,12 +122,12 @@ Public Class IssueEventAttachmentViewModelCollection
         End Get
     End Property
 
-    Public Sub New(ByVal OperationMode As OperationModeEnum, ByVal IssueEventViewModel As IssueEventViewModel)
+    Public Sub New(ByVal OperationMode As TortenixEnums.OperationModeEnum, ByVal IssueEventViewModel As IssueEventViewModel)
         Me.OperationMode = OperationMode
         ParentViewModel = IssueEventViewModel
         ' The master database is used only in SupportIssue mode, and only by
         ' LoadLookupEventAttachmentsAsync. The other constructors leave it False.
-        UseMasterDatabase = (Me.OperationMode = OperationModeEnum.SupportIssue)
+        UseMasterDatabase = (Me.OperationMode = TortenixEnums.OperationModeEnum.SupportIssue)
     End Sub
 
     Public Sub NextAttachment()

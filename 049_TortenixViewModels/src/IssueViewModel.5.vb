@@ -483,4 +483,47 @@ Partial Public Class IssueViewModel
         Return Await MyBase.GetItem(IncludeDependantsMask:=IncludeDependantsMask)
     End Function
 
+    ''' <summary>
+    ''' Loads the issue's events from the lookup table (from the support database when the list
+    ''' holds support issues) for the issue detail view.
+    ''' </summary>
+    Public Async Function LoadIssueEventsAsync() As Task(Of ServerReplyContext)
+        Dim OperationMode As TortenixEnums.OperationModeEnum = If(ParentCollection Is Nothing, TortenixEnums.OperationModeEnum.SupportIssue, ParentCollection.OperationMode)
+        IssueEventViewModelCollection = New IssueEventViewModelCollection(OperationMode, Me)
+        Dim Reply = Await IssueEventViewModelCollection.LoadLookupEventItemsAsync(IssueID)
+        If Not Reply.Success Then DisplayErrorMessage("Load Issue Events", Reply.ErrorContext, Nothing)
+        RaisePropertyChanged("IssueEventViewModelCollection")
+        Return Reply
+    End Function
+
+    Public Async Function LoadCustomerID_CustomerLKAsync() As Task
+        Dim ID As Guid? = CustomerID
+        If ID Is Nothing Then Exit Function
+        Dim Reply = Await New CustomerProxy().CustomerLookupItemAsync(ID.Value, False)
+        If Reply.Success Then
+            m_CustomerID_CustomerLK = New LKCustomerViewModel With {.LKCustomerModel = Reply.Model}
+            RaisePropertyChanged("CustomerID_CustomerLK")
+            RaisePropertyChanged("CustomerID_DisplayName")
+        Else
+            DisplayErrorMessage("Lookup Customer", Reply.ErrorContext, Nothing)
+        End If
+    End Function
+
+    ' The lookup rows offered for choice: those not archived.
+    Private Function IsAvailableIssueSeverity(x As LKIssueSeverityViewModel) As Boolean
+        Return Not x.Archive
+    End Function
+
+    Private Function IsAvailableIssueClassification(x As LKIssueClassificationViewModel) As Boolean
+        Return Not x.Archive
+    End Function
+
+    Private Function IsAvailableIssueTeam(x As LKIssueTeamViewModel) As Boolean
+        Return Not x.Archive
+    End Function
+
+    Private Function IsAvailableIssueArea(x As LKIssueAreaViewModel) As Boolean
+        Return Not x.Archive
+    End Function
+
 End Class

@@ -84,7 +84,7 @@ Partial Public Class IssueViewModel
   End Function
 
 
-  Public Async Function UpdateLKData(ByVal IssueProxy As IssueProxy) As Task Implements IHaveLks.UpdateLKData
+  Public Async Function UpdateLKData(ByVal IssueProxy As IssueProxy) As Task
     'update the LK data
     If Me.ItemModel.WasAddedOrModified() Then
       Dim ls As New syncIssueModel

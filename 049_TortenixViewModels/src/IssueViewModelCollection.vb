@@ -1113,9 +1113,9 @@ Public Class IssueViewModelCollection
             UserByClassificationsSeries = UserByCategoryList(Issue.LKIssueViewModel.IssueClassificationDsc)
           Else
 
-            Dim UserByClassifications As New ObservableCollection(Of UserByClassification)
+            Dim UserByClassifications As New ObservableCollection(Of ChartStringValuePair)
             For Each User In UserList
-              UserByClassifications.Add(New UserByClassification With {.Label = User, .Value = 0})
+              UserByClassifications.Add(New ChartStringValuePair With {.Label = User, .Value = 0})
             Next
             UserByClassificationsSeries = New SeriesViewModel With {.Source = UserByClassifications, .Type = TortenixCoreEnums.SeriesType.StackedColumn100, .Title = Issue.LKIssueViewModel.IssueClassificationDsc, .XPath = "Label", .YPath = "Value"}
             UserByCategoryList.Add(Issue.LKIssueViewModel.IssueClassificationDsc, UserByClassificationsSeries)
@@ -1124,7 +1124,7 @@ Public Class IssueViewModelCollection
           ' This lookup always finds an item. UserList holds every distinct RaisedByName in
           ' vmFilteredList, the issue being counted comes from that same list, and each new
           ' series is seeded with all those users at zero.
-          Dim UserClassifiactionItem = (From X In CType(UserByClassificationsSeries.Source, ObservableCollection(Of UserByClassification)) Where X.Label = Issue.RaisedByName).FirstOrDefault
+          Dim UserClassifiactionItem = (From X In CType(UserByClassificationsSeries.Source, ObservableCollection(Of ChartStringValuePair)) Where X.Label = Issue.RaisedByName).FirstOrDefault
           UserClassifiactionItem.Value += 1
 
         End If
@@ -1446,7 +1446,7 @@ Public Class IssueViewModelCollection
     Dim LoadLookupListItemsReply As ServerLKModelListReplyContext(Of LKIssueModel)
 
     Select Case ProxySchemaType
-      Case TortenixEnums.OperationModeEnum.Live
+      Case TortenixEnums.OperationModeEnum.CustomerIssues
         LoadLookupListItemsReply = Await IssueProxy.IssueLookupAsync("", UseMasterDatabase)
       Case Else
         LoadLookupListItemsReply = Await IssueProxy.IssueLookupAsync("", UseMasterDatabase)

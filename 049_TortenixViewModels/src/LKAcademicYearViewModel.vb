@@ -122,15 +122,6 @@ Public Class LKAcademicYearViewModelCollection
     End Function
 
 
-    ''' <summary>
-    ''' Whether the date falls in this academic year, the years being numbered as
-    ''' CoreFunctions.AcademicYearNo numbers them from the configuration's start month.
-    ''' </summary>
-    Public Function IsAcademicYearForDate(Value As Date) As Boolean
-        Dim StartMonth As Integer = If(EnsembleViewModel.CurrentConfiguration Is Nothing, 1, CInt(EnsembleViewModel.CurrentConfiguration.StartAcademicYearMonth))
-        Return Tortenix.Core.CoreFunctions.AcademicYearNo(Value, StartMonth) = Me.AcademicYearNo
-    End Function
-
 End Class
 
 
@@ -447,5 +438,14 @@ Public Class LKAcademicYearViewModel
     End Function
 #End Region
 
+
+    ''' <summary>
+    ''' Whether the date falls in this academic year, the years being numbered as
+    ''' CoreFunctions.AcademicYearNo numbers them from the configuration's start month.
+    ''' </summary>
+    Public Function IsAcademicYearForDate(Value As Date) As Boolean
+        Dim StartMonth As Integer = If(EnsembleViewModel.CurrentConfiguration Is Nothing, 1, CInt(EnsembleViewModel.CurrentConfiguration.StartAcademicYearMonth))
+        Return Tortenix.Core.CoreFunctions.AcademicYearNo(Value, StartMonth) = Me.AcademicYearNo
+    End Function
 
 End Class

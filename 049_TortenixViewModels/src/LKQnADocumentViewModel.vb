@@ -94,8 +94,8 @@ Public Class LKQnADocumentViewModel
         Get
             ' Without a model the type reads as Document, so the formatted text shows "Document"
             ' rather than an empty string.
-            If Core.ViewModels.Bootstrapper.isDesignMode Then Return Models.QnADocumentTypeEnum.Document
-            If LKQnADocumentModel Is Nothing Then Return Models.QnADocumentTypeEnum.Document
+            If Core.ViewModels.Bootstrapper.isDesignMode Then Return TortenixEnums.QnADocumentTypeEnum.Document
+            If LKQnADocumentModel Is Nothing Then Return TortenixEnums.QnADocumentTypeEnum.Document
             Return LKQnADocumentModel.QnADocumentType
         End Get
     End Property
@@ -107,9 +107,9 @@ Public Class LKQnADocumentViewModel
                 ' Only Document and SetOfAnswers have text; any other stored byte formats as an
                 ' empty string. A value from UserGetFormattedValue replaces this mapping entirely.
                 Select Case QnADocumentType
-                    Case Models.QnADocumentTypeEnum.Document
+                    Case TortenixEnums.QnADocumentTypeEnum.Document
                         strFormatted = "Document"
-                    Case Models.QnADocumentTypeEnum.SetOfAnswers
+                    Case TortenixEnums.QnADocumentTypeEnum.SetOfAnswers
                         strFormatted = "Set of Answers"
                     Case Else
                         strFormatted = ""
@@ -187,8 +187,8 @@ Public Class LKQnADocumentViewModel
     Public ReadOnly Property QnADocumentAudience As Byte Implements ILKQnADocumentViewModel.QnADocumentAudience
         Get
             ' Without a model the audience reads as Parent alone.
-            If Core.ViewModels.Bootstrapper.isDesignMode Then Return Models.QnADocumentAudienceEnum.Parent
-            If LKQnADocumentModel Is Nothing Then Return Models.QnADocumentAudienceEnum.Parent
+            If Core.ViewModels.Bootstrapper.isDesignMode Then Return TortenixEnums.QnADocumentAudienceEnum.Parent
+            If LKQnADocumentModel Is Nothing Then Return TortenixEnums.QnADocumentAudienceEnum.Parent
             Return LKQnADocumentModel.QnADocumentAudience
         End Get
     End Property
@@ -200,19 +200,19 @@ Public Class LKQnADocumentViewModel
                 ' Audience is a bit set. Each flag present is appended in the fixed order Parent,
                 ' Teacher, User, Pupil, joined by " Or ". A value holding the Parent and Pupil
                 ' bits gives "Parent Or Pupil"; a value with none of these bits gives "".
-                If (QnADocumentAudience And Models.QnADocumentAudienceEnum.Parent) Then
+                If (QnADocumentAudience And TortenixEnums.QnADocumentAudienceEnum.Parent) Then
                     If strFormatted <> "" Then strFormatted &= " Or "
                     strFormatted &= "Parent"
                 End If
-                If (QnADocumentAudience And Models.QnADocumentAudienceEnum.Teacher) Then
+                If (QnADocumentAudience And TortenixEnums.QnADocumentAudienceEnum.Teacher) Then
                     If strFormatted <> "" Then strFormatted &= " Or "
                     strFormatted &= "Teacher"
                 End If
-                If (QnADocumentAudience And Models.QnADocumentAudienceEnum.User) Then
+                If (QnADocumentAudience And TortenixEnums.QnADocumentAudienceEnum.User) Then
                     If strFormatted <> "" Then strFormatted &= " Or "
                     strFormatted &= "User"
                 End If
-                If (QnADocumentAudience And Models.QnADocumentAudienceEnum.Pupil) Then
+                If (QnADocumentAudience And TortenixEnums.QnADocumentAudienceEnum.Pupil) Then
                     If strFormatted <> "" Then strFormatted &= " Or "
                     strFormatted &= "Pupil"
                 End If

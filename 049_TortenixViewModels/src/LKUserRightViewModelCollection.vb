@@ -81,11 +81,11 @@ Public Class LKUserRightViewModelCollection
 
 #Region " Load Lookup Items "
   ''' <summary>
-  ''' Predicate and UseMaster are passed unchanged to the server lookup.
+  ''' Predicate is passed unchanged to the lookup; UseMaster picks the rights proxy's database.
   ''' </summary>
   Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "", Optional UseMaster As Boolean = False) As Task(Of ServerReplyContext)
-    Dim proxy As New UserRightProxy
-    Dim ReplyContext As ServerLKModelListReplyContext(Of LKUserRightModel) = Await proxy.UserRightLookupAsync(Predicate, UseMaster)
+    Dim proxy As New UserRightProxy(UseMaster)
+    Dim ReplyContext = Await proxy.UserRightLookupAsync(Predicate)
 
     If Not ReplyContext.Success Then
       ' A failed reply still sets an empty collection, so vmLK is not Nothing after loading and
@@ -400,7 +400,7 @@ Public Class LKUserRightViewModel
 
   Public Async Function GetItem(ID As Guid) As Task(Of ServerReplyContext)
     Dim proxy As New UserRightProxy
-    Dim ReplyContext As ServerLKModelReplyContext(Of LKUserRightModel) = Await proxy.UserRightLookupItemAsync(ID, False)
+    Dim ReplyContext = Await proxy.UserRightLookupItemAsync(ID)
 
     ' On failure the current model is kept and the server's failure is returned.
     If Not ReplyContext.Success Then Return ReplyContext.ToServerReplyContext

@@ -521,4 +521,12 @@ Public Class MarketingListViewModel
     Return Await Task.FromResult(True)
   End Function
 
+  ''' <summary>
+  ''' A visibility code the field's Select does not know hides the field, as the other record
+  ''' cards' Case Else does.
+  ''' </summary>
+  Private Function HideFieldCodeError(PropertyName As String) As Boolean
+    Return False
+  End Function
+
 End Class

@@ -29,24 +29,8 @@ Partial Public Class OnlinePaymentViewModel
       If InvoiceTransID IsNot Nothing Then
         If m_InvoiceTransID_DLInvoiceLK Is Nothing OrElse m_InvoiceTransID_DLInvoiceLK.ID <> InvoiceTransID Then
           ' The load runs on a thread-pool task that is never awaited, so this getter returns the
-          ' field as it stands at the time of the call, which is Nothing on the first read. An
-          ' exception thrown inside the task does not reach the caller.
-          Task.Run(Async Function()
-                     ' Checked again inside the task because the field may have been set between
-                     ' the outer test and the task starting. A lookup that is already loaded stops
-                     ' the query.
-                     If m_InvoiceTransID_DLInvoiceLK IsNot Nothing AndAlso m_InvoiceTransID_DLInvoiceLK.IsLoaded Then Return
-
-                     Dim db As New tblOnlinePaymentDataProxy
-                     ' Me.InvoiceTransID is read when the query runs on the task, not when the
-                     ' getter was called, so a key changed in between is the one used.
-                     Dim ss = Await db.GetList(Function(x) x.InvoiceTransID = Me.InvoiceTransID)
-                     Dim item = ss.FirstOrDefault
-                     ' PopulateLookup is called on the row fetched here, which is a separate
-                     ' object. Within this class only the setter writes
-                     ' m_InvoiceTransID_DLInvoiceLK. No matching rows means nothing is done.
-                     If item IsNot Nothing Then Await item.PopulateLookup()
-                   End Function)
+          ' field as it stands at the time of the call, which is Nothing on the first read.
+          Task.Run(Function() EnsureInvoiceTransID_DLInvoiceLKLoaded())
         End If
       End If
 

@@ -99,9 +99,7 @@ Partial Public Class PackageViewModel
             ' current field at once, so the first read gives Nothing or the old invoice. Each read
             ' made while the IDs differ starts another load.
             If Me.InvoiceTransID.HasValue AndAlso (If(m_InvoiceTransID_DLInvoiceLK IsNot Nothing, m_InvoiceTransID_DLInvoiceLK.ID <> Me.InvoiceTransID, True)) Then
-                Task.Run(Async Function()
-                             Await Me.LoadDLInvoiceLookupByID()
-                         End Function)
+                Task.Run(Function() EnsureInvoiceTransID_DLInvoiceLKLoaded())
             End If
             Return m_InvoiceTransID_DLInvoiceLK
         End Get

@@ -506,11 +506,7 @@ Partial Public Class PackageViewModel
           ' The lookup is fetched on a background task and this getter does not wait for it. The
           ' read that starts the fetch returns whatever was cached before: Nothing on first use,
           ' or the entry for the previous debtor. The new entry only appears on a later read.
-          System.Threading.Tasks.Task.Run(Async Function()
-                                            'Make async database access call
-                                            m_Debtor_DebtorLK = Await GetLKByID(Of LKDebtorViewModel)(False, Me.Debtor, "ID")
-
-                                          End Function)
+          System.Threading.Tasks.Task.Run(Function() EnsureDebtor_DebtorLKLoaded())
         End If
       End If
       Return m_Debtor_DebtorLK

@@ -906,6 +906,22 @@ Public Class PostTransactionViewModel
 #End Region
 
     ''' <summary>
+    ''' The dialog's buttons act through DialogBaseViewModel's exit and save commands; no other
+    ''' command is handled here.
+    ''' </summary>
+    Public Overrides Async Function ProcessCommandAsync(Param As Object) As Task(Of CommandReplyContext)
+        Return Await Task.FromResult(New CommandReplyContext(True))
+    End Function
+
+    ''' <summary>
+    ''' Everything the dialog shows is handed to it by its caller (CreateFromDLInvoiceLine), so
+    ''' there is nothing to load.
+    ''' </summary>
+    Public Overrides Async Function InitialiseDataloadAsync() As Task(Of ServerReplyContext)
+        Return Await Task.FromResult(New ServerReplyContext)
+    End Function
+
+    ''' <summary>
     ''' Save and Close is offered only once something has changed. Every other key falls through to
     ''' the base rules.
     ''' </summary>

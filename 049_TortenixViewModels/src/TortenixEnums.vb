@@ -94,6 +94,20 @@ Public Class TortenixEnums
     Public Enum QnADocumentTypeEnum
         QnADocument = 1
         QnASetofAnswers = 2
+        ' The names the lookup view model formats by.
+        Document = QnADocument
+        SetOfAnswers = QnASetofAnswers
+    End Enum
+
+    ''' <summary>
+    ''' The bits of a QnA document's QnADocumentAudience, as QnADocumentViewModel writes them into
+    ''' the knowledge base's Audience metadata.
+    ''' </summary>
+    Public Enum QnADocumentAudienceEnum
+        Parent = 1
+        Teacher = 2
+        User = 4
+        Pupil = 8
     End Enum
 
     ''' <summary>

@@ -37,7 +37,7 @@ Partial Public Class AuditionViewModel
 
             Case Is = "TortenixForm"
                 ' Only non-archived forms of the Audition type are offered.
-                Return LKList.Where(Function(x As ILKTortenixFormViewModel) Not x.Archive AndAlso x.TortenixFormType = TortenixFormModel.TortenixFormTypeSet.Audition).ToList
+                Return LKList.Where(Function(x As ILKTortenixFormViewModel) Not x.Archive AndAlso x.TortenixFormType = TortenixFormModel.TortenixFormTypeEnum.AuditionApplication).ToList
 
             Case Is = "ServiceType"
                 Return LKList.Where(Function(x As ILKServiceTypeViewModel) Not x.Archive AndAlso x.ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategorySetEnum.Audition).ToList

@@ -388,9 +388,9 @@ Namespace Global.Tortenix.Xperios.ViewModels
                         Return True
                     Case TortenixCoreEnums.CheckVisibilityEnum.Code
                         If (Me.ViewMode = Tortenix.Core.ViewModels.TortenixCoreEnums.ViewModeEnum.Output) Then
-                            ' In Output mode a type equal to nvm hides the field. Every other
+                            ' In Output mode a type of 0 (no value) hides the field. Every other
                             ' value, including ones with no formatted text, stays visible.
-                            If (Me.LedgerCode_LedgerCodeType = LedgerCodeModel.LedgerCodeTypeEnum.nvm) Then
+                            If (Me.LedgerCode_LedgerCodeType = 0) Then
                                 Return False
                             Else
                                 Return True
