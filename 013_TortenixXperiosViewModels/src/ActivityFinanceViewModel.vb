@@ -6,6 +6,8 @@ Partial Public Class ActivityFinanceViewModel
 
     Private m_CalculationOutput As CalculationOutput
     Private m_PupilActivityViewModel As PupilActivityViewModel
+    Private m_DLInvoiceViewModel As DLInvoiceViewModel
+    Private m_DLInvoiceLineViewModel As DLInvoiceLineViewModel
 
     'Public properties
 

@@ -183,7 +183,7 @@ Partial Public Class ActivityLevelViewModel
 
                     Select Case Me.ViewMode
 
-                        Case TortenixCoreEnums.ObjectStateEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
 
                             ' VB string equality treats Nothing as "", so in view mode a missing
                             ' description is hidden as well as an empty one.

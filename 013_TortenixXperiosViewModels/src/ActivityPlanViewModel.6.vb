@@ -523,6 +523,12 @@ Partial Public Class ActivityPlanViewModel
             Return If(Me.VenueID_ContactLK Is Nothing, Nothing, Me.VenueID_ContactLK.ContactName)
         End Get
     End Property
+    Public ReadOnly Property VenueID_DisplayName() As String
+        Get
+            If Bootstrapper.IsDesignMode Then Return "(DisplayName)"
+            Return If(Me.VenueID_ContactLK Is Nothing, Nothing, Me.VenueID_ContactLK.DisplayName)
+        End Get
+    End Property
     ''' <summary>
     ''' Gets the Void Label of the VenueID_ContactName Property
     ''' </summary>

@@ -47,7 +47,7 @@ Public Class Activity_SelectByContactIDViewModelCollection
 
 
 	Overloads Function Add(ByVal Activity_SelectByContactIDModel As Activity_SelectByContactIDModel) As Activity_SelectByContactIDViewModel
-		Add = New Activity_SelectByContactIDViewModel(Me, isDirty:=True) With {.ItemModel = Activity_SelectByContactIDModel}
+		Add = New Activity_SelectByContactIDViewModel(Me, True) With {.ItemModel = Activity_SelectByContactIDModel}
 	End Function
 
 	Public ReadOnly Property DebtorActivityList As IEnumerable(Of Activity_SelectByContactIDViewModel)
@@ -84,7 +84,7 @@ Public Class Activity_SelectByContactIDViewModelCollection
                VmList.Clear()
                For Each ItemModel In ServerReply.ModelList
                    ' Items load one after another, each awaited before the next starts.
-                   Await New Activity_SelectByContactIDViewModel(Me, isDirty:=True) With {.ItemModel = ItemModel}.InitialiseDataloadAsync
+                   Await New Activity_SelectByContactIDViewModel(Me, True) With {.ItemModel = ItemModel}.InitialiseDataloadAsync
                Next
 
                RaisePropertyChanged("vmList")

@@ -339,7 +339,7 @@ Partial Public Class ApplicationLineViewModelCollection
     Await LoadListAsync(ReplyContext, True)
 
     'Check if Lookups are loaded
-    If (IsDependancyViewModel = False AndAlso ReplyContext.Model IsNot Nothing) Then
+    If (IsDependancyViewModel = False AndAlso ReplyContext.ModelList IsNot Nothing) Then
       ' Lookups are only fetched when this collection holds its own lists and the reply carried
       ' a model. Otherwise LookupsLoaded keeps its previous value. The list is loaded first, so
       ' the lines are present even if the lookup load fails to set the flag.
@@ -367,7 +367,7 @@ Partial Public Class ApplicationLineViewModelCollection
     Await LoadListAsync(ReplyContext, True)
 
     'Check if Lookups are loaded
-    If (IsDependancyViewModel = False AndAlso ReplyContext.Model IsNot Nothing) Then
+    If (IsDependancyViewModel = False AndAlso ReplyContext.ModelList IsNot Nothing) Then
       ' As for contacts, lookups are skipped in dependency mode or when the reply has no model.
       LookupsLoaded = Await LoadLookupsAsync()
     End If

@@ -10,9 +10,9 @@ Partial Public Class ApplicationViewModel
 
     Protected Friend Async Function GetLinkedTablesAsync() As Task(Of ServerReplyContext)
 
-        If (Me.IncludeDependantsMask And IncludeDependantFlags.ApplicationLines) Then Await Me.ApplicationLineViewModelCollection.LoadLookupsAsync()
+        If (Me.IncludeDependantsMask And ApplicationDependantEnum.ApplicationLineModel) Then Await Me.ApplicationLineViewModelCollection.LoadLookupsAsync()
 
-        If (Me.IncludeDependantsMask And IncludeDependantFlags.ApplicationLines) Then
+        If (Me.IncludeDependantsMask And ApplicationDependantEnum.ApplicationLineModel) Then
 
             Dim loReply As ServerReplyContext = Await Me.ApplicationLineViewModelCollection.InitialiseDataloadAsync
             Using loReply
@@ -38,7 +38,7 @@ Partial Public Class ApplicationViewModel
     Protected Overrides Async Function LoadLinkedTablesAsync() As Task(Of ServerReplyContext)
 
         ' Fills the list from ApplicationLineModels, which GetLinkedTablesAsync sets.
-        If (Me.IncludeDependantsMask And IncludeDependantFlags.ApplicationLines) Then Await Me.ApplicationLineViewModelCollection.LoadDependantListAsync(Me.ItemModel.ApplicationLineModels)
+        If (Me.IncludeDependantsMask And ApplicationDependantEnum.ApplicationLineModel) Then Await Me.ApplicationLineViewModelCollection.LoadDependantListAsync(Me.ItemModel.ApplicationLineModels)
 
         Return Await Task.FromResult(New ServerReplyContext())
     End Function

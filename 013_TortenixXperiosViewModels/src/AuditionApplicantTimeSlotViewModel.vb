@@ -415,7 +415,7 @@ Partial Public Class AuditionApplicantTimeSlotViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
                     Select Case ViewMode
-                        Case Tortenix.Core.ViewModels.BaseViewModel.LookupViewModeEnum.List
+                        Case TortenixCoreEnums.ViewModeEnum.List
 
                             ' In list mode, a slot time equal to Date.MinValue (lookup not loaded
                             ' or no value) hides the column. Every other mode shows it.
@@ -542,7 +542,7 @@ Partial Public Class AuditionApplicantTimeSlotViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
 
                     Select Case ViewMode
-                        Case Tortenix.Core.ViewModels.BaseViewModel.LookupViewModeEnum.List
+                        Case TortenixCoreEnums.ViewModeEnum.List
 
                             ' In list mode, a zero duration hides the column. A slot lookup that
                             ' has not been loaded also gives zero here.
@@ -570,12 +570,12 @@ Partial Public Class AuditionApplicantTimeSlotViewModel
         Return Await GetItemAsync()
     End Function
 
-    Public Overrides Async Function GetItemAsync(Optional IncludeDependantsMask As Integer = IncludeDependantsEnum.None) As Task(Of ServerReplyContext)
+    Public Overrides Async Function GetItemAsync(Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
         ' The ID comes from the AuditionApplicantTimeSlot property. Without an ItemModel, that
         ' value is read from the lookup's "ID" field.
         Return Await GetItemAsync(AuditionApplicantTimeSlot, IncludeDependantsMask)
     End Function
-    Public Overrides Async Function GetItemAsync(ID As Guid, Optional IncludeDependantsMask As Integer = IncludeDependantsEnum.None) As Task(Of ServerReplyContext)
+    Public Overrides Async Function GetItemAsync(ID As Guid, Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
 
         Me.IncludeDependantsMask = IncludeDependantsMask
 

@@ -254,7 +254,7 @@ Partial Public Class AuditionApplicantViewModel
     ''' </summary>
     Public ReadOnly Property Debtor_LastCardPaymentStatus_CardExpired_Visible As Boolean
         Get
-            Select Case UserCodeCheckVisibility(NameOf(Debtor_LastCardPaymentStatus_CardExpired))
+            Select Case UserCodeCheckVisibility("Debtor_LastCardPaymentStatus_CardExpired")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -273,7 +273,7 @@ Partial Public Class AuditionApplicantViewModel
     ''' </summary>
     Public ReadOnly Property Debtor_LastCardPaymentStatus_Failed_Visible As Boolean
         Get
-            Select Case UserCodeCheckVisibility(NameOf(Debtor_LastCardPaymentStatus_Failed))
+            Select Case UserCodeCheckVisibility("Debtor_LastCardPaymentStatus_Failed")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -291,7 +291,7 @@ Partial Public Class AuditionApplicantViewModel
     ''' </summary>
     Public ReadOnly Property Debtor_LastCardPaymentStatus_Pending_Visible As Boolean
         Get
-            Select Case UserCodeCheckVisibility(NameOf(Debtor_LastCardPaymentStatus_Pending))
+            Select Case UserCodeCheckVisibility("Debtor_LastCardPaymentStatus_Pending")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -309,7 +309,7 @@ Partial Public Class AuditionApplicantViewModel
     ''' </summary>
     Public ReadOnly Property Debtor_LastCardPaymentStatus_Successful_Visible As Boolean
         Get
-            Select Case UserCodeCheckVisibility(NameOf(Debtor_LastCardPaymentStatus_Successful))
+            Select Case UserCodeCheckVisibility("Debtor_LastCardPaymentStatus_Successful")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -327,7 +327,7 @@ Partial Public Class AuditionApplicantViewModel
     ''' </summary>
     Public ReadOnly Property Debtor_LastCardPaymentStatus_ErrorInProcess_Visible As Boolean
         Get
-            Select Case UserCodeCheckVisibility(NameOf(Debtor_LastCardPaymentStatus_ErrorInProcess))
+            Select Case UserCodeCheckVisibility("Debtor_LastCardPaymentStatus_ErrorInProcess")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show

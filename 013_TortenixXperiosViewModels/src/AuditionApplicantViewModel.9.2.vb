@@ -24,7 +24,7 @@ Partial Public Class AuditionApplicantViewModel
                         ' returned as it is. It is not compared with Bursary1, not stored in
                         ' m_Bursary1_BursaryLK, and is the same object Bursary2_BursaryLK returns.
                         If ParentCollection.ParentUpdateableViewModel.GetType Is GetType(BursaryViewModel) Then
-                            Dim vm As VMBase = ParentCollection.ParentUpdateableViewModel
+                            Dim vm = ParentCollection.ParentUpdateableViewModel
                             Dim ct As BursaryViewModel = DirectCast(vm, BursaryViewModel)
                             Return ct.LKBursaryViewModel
                         End If
@@ -180,7 +180,7 @@ Partial Public Class AuditionApplicantViewModel
                         ' As for Bursary1, this branch ignores Bursary2's ID and returns the
                         ' parent's single LKBursaryViewModel, uncached.
                         If ParentCollection.ParentUpdateableViewModel.GetType Is GetType(BursaryViewModel) Then
-                            Dim vm As VMBase = ParentCollection.ParentUpdateableViewModel
+                            Dim vm = ParentCollection.ParentUpdateableViewModel
                             Dim ct As BursaryViewModel = DirectCast(vm, BursaryViewModel)
                             Return ct.LKBursaryViewModel
                         End If
@@ -328,11 +328,11 @@ Partial Public Class AuditionApplicantViewModel
                     ' different ID.
                     If m_Booker_ContactLK.ID = Booker = False Then
                         'reload it
-                        System.Threading.Tasks.Task.Run(Async Function() Await Tortenix.Core.ViewModels.VMBase.EnsureLookupLoadedAsync(m_Booker_ContactLK, Booker_ContactLK))
+                        System.Threading.Tasks.Task.Run(Function() EnsureBooker_ContactLKLoadedAsync())
                     End If
                 Else
                     '--- nothing has been loaded, so load it
-                    System.Threading.Tasks.Task.Run(Async Function() Await Tortenix.Core.ViewModels.VMBase.EnsureLookupLoadedAsync(m_Booker_ContactLK, Booker_ContactLK))
+                    System.Threading.Tasks.Task.Run(Function() EnsureBooker_ContactLKLoadedAsync())
                 End If
             Else
                 ' With no Booker the cached contact is dropped, so a later selection cannot be
@@ -362,6 +362,21 @@ Partial Public Class AuditionApplicantViewModel
         End Set
     End Property
     Private m_Booker_ContactLK As LKContactViewModel
+
+    ''' <summary>
+    ''' Reads the booker's contact by key when the held one is missing or belongs to another booker
+    ''' (the form ExamSessionApplicantViewModel uses), and raises the change so bindings read it again.
+    ''' </summary>
+    Public Async Function EnsureBooker_ContactLKLoadedAsync() As Task
+        If Not Booker.HasValue Then Exit Function
+        If m_Booker_ContactLK Is Nothing OrElse m_Booker_ContactLK.ID <> Booker.Value Then
+            Dim Reply = Await New ContactProxy(UseMaster).ContactLookupItemAsync(Booker.Value)
+            If Reply.Success Then
+                m_Booker_ContactLK = New LKContactViewModel With {.LKContactModel = Reply.Model}
+                RaisePropertyChanged("Booker_ContactLK")
+            End If
+        End If
+    End Function
 
     Public ReadOnly Property Booker_DisplayName As String
         Get

@@ -25,11 +25,11 @@ Partial Public Class AuditionApplicantViewModelCollection
 
                 ' Each dependant collection loads only when its bit is set in the flag. For
                 ' example, passing both flags combined with Or fills both items and time slots.
-                If AuditionApplicantDependantsFlag And AuditionApplicantDependantEnum.AuditionApplicantItemModels Then
+                If AuditionApplicantDependantsFlag And AuditionApplicantDependantEnum.AuditionApplicantItemModel Then
                     Await vmAuditionApplicant.AuditionApplicantItemViewModelCollection.LoadDependantListAsync(ListReply.Model.AuditionApplicantItemModels)
                 End If
 
-                If AuditionApplicantDependantsFlag And AuditionApplicantDependantEnum.AuditionApplicantTimeSlotModels Then
+                If AuditionApplicantDependantsFlag And AuditionApplicantDependantEnum.AuditionApplicantTimeSlotModel Then
                     Await vmAuditionApplicant.AuditionApplicantTimeSlotViewModelCollection.LoadDependantListAsync(ListReply.Model.AuditionApplicantTimeSlotModels)
                 End If
 

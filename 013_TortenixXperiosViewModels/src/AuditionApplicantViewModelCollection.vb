@@ -402,7 +402,7 @@ Partial Public Class AuditionApplicantViewModelCollection
 			' Matching is by ID only, and FirstOrDefault takes the first view model with that
 			' ID. If VmList holds the same ID twice, only the first one receives the new
 			' model.
-			Dim _objItemViewModel As AuditionApplicantViewModel = Me.VmList.Where(Function(x) x.ID = objNextItemModel.ID).FirstOrDefault
+			Dim _objItemViewModel As AuditionApplicantViewModel = Me.VmList.Where(Function(x) x.ID = objNextItemModel.AuditionApplicant).FirstOrDefault
 
 			' A view model already loaded for this ID is reused and only its model is swapped.
 			' This keeps the object the screen already holds, so only unseen IDs get a new

@@ -24,7 +24,7 @@ Partial Public Class AuditionViewModel
                     Await LoadListLookupsAsync(VMAuditionListLookupEnum.DiscountCode)
                     Await LoadListLookupsAsync(VMAuditionListLookupEnum.LearningDuration)
 
-                    AuditionApplicantViewModelCollection.FilterBy = FilterByEnum.FilterByAudition
+                    AuditionApplicantViewModelCollection.FilterBy = PupilActivityViewModelCollection.FilterByEnum.FilterByAudition
                     AuditionApplicantViewModelCollection.FilteredKey = Audition
                     ' This is Nothing when the current academic year is not in
                     ' AvailableAcademicYearLK.

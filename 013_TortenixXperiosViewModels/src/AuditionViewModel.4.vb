@@ -604,9 +604,9 @@ Partial Public Class AuditionViewModel
             If UserGetFormattedValue("LedgerCode_LedgerCodeType", retVal) Then Return retVal
             'standard format
             Select Case LedgerCode_LedgerCodeType
-                Case TortenixCoreEnums.LedgerCodeTypeEnum.Asset
+                Case LedgerCodeModel.LedgerCodeTypeEnum.Asset
                     Return "Asset"
-                Case TortenixCoreEnums.LedgerCodeTypeEnum.Income
+                Case LedgerCodeModel.LedgerCodeTypeEnum.Income
                     Return "Income"
                 Case Else : Return ""
             End Select

@@ -236,7 +236,7 @@ Partial Public Class AuditionViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case BaseViewModelCodeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             ' Only View mode hides an empty value. Every other mode shows the
                             ' field so a value can be entered.
                             If ActivityLevel Is Nothing Then Return False Else Return True
@@ -322,7 +322,7 @@ Partial Public Class AuditionViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case BaseViewModelCodeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             ' In View mode a section left empty is hidden. In other modes the
                             ' field stays visible for entry.
                             If ActivitySection Is Nothing Then Return False Else Return True
@@ -407,7 +407,7 @@ Partial Public Class AuditionViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case BaseViewModelCodeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             ' In View mode an empty form reference is hidden. In other modes it is
                             ' shown.
                             If AdditionalInformationForm Is Nothing Then Return False Else Return True
@@ -578,7 +578,7 @@ Partial Public Class AuditionViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show : Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case BaseViewModelCodeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             ' In Visual Basic, Nothing compares equal to "", so View mode hides
                             ' the field for both a null and an empty Audience.
                             If Audience = "" Then Return False Else Return True

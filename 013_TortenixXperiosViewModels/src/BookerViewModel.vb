@@ -59,7 +59,7 @@ Public Class BookerViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    Dim TempViewMode As XperiosEnums.ViewModeEnum = ViewMode
+                    Dim TempViewMode As TortenixCoreEnums.ViewModeEnum = ViewMode
                     Return True
                 Case Else
                     Return False

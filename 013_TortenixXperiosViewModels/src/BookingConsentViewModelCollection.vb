@@ -337,7 +337,7 @@ Public Class BookingConsentViewModelCollection
       ' Set the model into the viewmodel.
       Me.VmList.Clear()
 
-      Call Await New BookingConsentViewModel(Me, True, rContext.Model, Nothing, False).InitialiseDataloadAsync()
+      Await New BookingConsentViewModel(Me, True, rContext.Model, Nothing, False).InitialiseDataloadAsync()
 
       ' Load lookups
       If Not Me.IsDependancyViewModel Then
@@ -372,7 +372,7 @@ Public Class BookingConsentViewModelCollection
       ' Paging: Offset 0 replaces the list and any other offset appends to it. For example,
       ' Offset 0 with Take 50 loads the first page, and Offset 50 with Take 50 adds the next 50
       ' rows.
-      Call Await Me.LoadListAsync(rContext, (Offset = 0))
+      Await Me.LoadListAsync(rContext, (Offset = 0))
 
       Return rContext.ToServerReplyContext
 
@@ -471,7 +471,7 @@ Public Class BookingConsentViewModelCollection
 
       ' Load the results
       For Each item In ServerReply.ModelList
-        Call Await New BookingConsentViewModel(Me, True, item, Nothing, False).InitialiseDataloadAsync()
+        Await New BookingConsentViewModel(Me, True, item, Nothing, False).InitialiseDataloadAsync()
       Next
 
       Call Me.RaisePropertyChanged("VmList")
@@ -504,10 +504,10 @@ Public Class BookingConsentViewModelCollection
 
       End If
 
-      Call Await vm.InitialiseDataloadAsync()
+      Await vm.InitialiseDataloadAsync()
       ' Linked tables are loaded only on this dependant path; LoadListAsync initialises items
       ' without them.
-      Call Await vm.GetLinkedTablesAsync()
+      Await vm.GetLinkedTablesAsync()
 
     Next
 

@@ -22,8 +22,8 @@ Partial Public Class BookingLineViewModelCollection
         Dim ItemVm As BookingLineViewModel
 
         For Each item In ItemList
-            ' Matching by Id keeps an existing view model instance and only replaces its model.
-            ItemVm = (From Vm In VmList Where Vm.ItemModel.Id = item.Id).FirstOrDefault()
+            ' Matching by BookingLineID keeps an existing view model instance and only replaces its model.
+            ItemVm = (From Vm In VmList Where Vm.ItemModel.BookingLineID = item.BookingLineID).FirstOrDefault()
             If ItemVm Is Nothing Then
                 ItemVm = New BookingLineViewModel(Me, True, item)
             Else
@@ -44,7 +44,7 @@ Partial Public Class BookingLineViewModelCollection
 
         ' Only added, changed or deleted lines go into the single batch. With none, no server call
         ' is made.
-        Dim modelList = (From x In VmList Where x.WasAddedOrModifiedOrDeleted()).Select(Function(BookingLineViewModel) BookingLineViewModel.ItemModel).ToList()
+        Dim modelList = (From x In VmList Where x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.IsUpdateRequired(ObjectStateAction)).Select(Function(BookingLineViewModel) BookingLineViewModel.ItemModel).ToList()
 
         If modelList.Count > 0 Then
 
@@ -79,7 +79,7 @@ Partial Public Class BookingLineViewModelCollection
         Next
 
         'Remove Deleted Vms
-        For Each ItemVm In (From x As BookingLineViewModel In VmList Where x.WasDeletedOnly).ToList()
+        For Each ItemVm In (From x As BookingLineViewModel In VmList Where x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.WasDeleted()).ToList()
             ItemVm.ItemModel.AcceptAllChanges()
             If ItemVm.ItemModel.ObjectState = ObjectStateEnum.Deleted Then
                 ' Removing inside the loop works because it walks a ToList copy, not VmList

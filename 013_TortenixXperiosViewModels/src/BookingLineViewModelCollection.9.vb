@@ -12,12 +12,12 @@ Partial Public Class BookingLineViewModelCollection
     ''' Returns an empty list, never Nothing, when no line qualifies.
     ''' </summary>
     Public Function GetChangedModels() As List(Of BookingLineModel)
-        Return (From bi In Me Where bi.ItemModelBase.WasAddedOrModifiedOrDeleted Select bi.ItemModel).ToList()
+        Return (From bi In Me.VmList Where bi.ItemModelBase.WasAddedOrModifiedOrDeleted Select bi.ItemModel).ToList()
     End Function
 
     Public Function IsBookingLineDataChanged() As Boolean
         ' Lines without an ItemModelBase count as unchanged and never make this True.
-        Return Me.Any(Function(x) x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.WasAddedOrModifiedOrDeleted)
+        Return Me.VmList.Any(Function(x) x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.WasAddedOrModifiedOrDeleted)
     End Function
 
 #End Region

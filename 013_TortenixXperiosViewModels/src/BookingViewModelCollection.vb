@@ -753,10 +753,10 @@ Public Class BookingViewModelCollection
             ' This is a bitwise test of the flag. For example, BookingLine Or BookingPupil
             ' loads both dependant lists, and a flag with neither bit set loads only the
             ' booking itself.
-            If (BookingDependantsFlag And Models.BookingDependantEnum.BookingLine) = Models.BookingDependantEnum.BookingLine Then
+            If (BookingDependantsFlag And Models.BookingDependantEnum.BookingLineModel) = Models.BookingDependantEnum.BookingLineModel Then
                 Await NewViewModel.BookingLineViewModelCollection.LoadDependantListAsync(ServerReply.Model.BookingLineModels)
             End If
-            If (BookingDependantsFlag And Models.BookingDependantEnum.BookingPupil) = Models.BookingDependantEnum.BookingPupil Then
+            If (BookingDependantsFlag And Models.BookingDependantEnum.BookingPupilModel) = Models.BookingDependantEnum.BookingPupilModel Then
                 Await NewViewModel.BookingPupilViewModelCollection.LoadDependantListAsync(ServerReply.Model.BookingPupilModels)
             End If
 

@@ -50,7 +50,7 @@ Public Class BusManHireRemissionSubsidyApprovalListViewModel : Inherits DialogVi
     Public Overrides Function DefineMenuToolBar() As List(Of ToolBarItem)
         MyBase.DefineMenuToolBar()
 
-        Tortenix.Xperios.Core.XperiosViewModel.MergeToolbars(Me.ToolBarItems, m_PupilActivityViewModelCollection.DefinePupilActivityMenuToolBar(ServiceTypeModel.ServiceTypeCategorySetEnum.BusManHire, True))
+        XperiosViewModel.MergeToolbars(Me.ToolBarItems, m_PupilActivityViewModelCollection.DefinePupilActivityMenuToolBar(ServiceTypeModel.ServiceTypeCategorySetEnum.BusManHire, True))
 
         Return ToolBarItems
     End Function

@@ -2,7 +2,6 @@ Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.Core.CoreEnums
 Imports Tortenix.Xperios.Core.Data
 Imports Tortenix.Xperios.Core.DataEnums
-Imports Tortenix.Xperios.ViewModels.IPupilActivityViewModelCollection
 Imports Tortenix.Xperios.ViewModels.PupilActivityViewModelCollection
 
 ''' <summary>
@@ -332,10 +331,10 @@ Public Class BusManTuitionApplicantListViewModel
 
                     ' Both the list and the current applicant's hire go back to Summary before
                     ' saving, and this happens whether or not the save succeeds.
-                    PupilActivityViewModelCollection.PupilActivityViewMode = PupilActivityViewModeEnum.Summary
+                    PupilActivityViewModelCollection.PupilActivityViewMode = IPupilActivityViewModelCollection.PupilActivityViewModeEnum.Summary
 
                     If TuitionApplicant IsNot Nothing AndAlso TuitionApplicant.HireViewModel IsNot Nothing Then
-                        TuitionApplicant.HireViewModelCollection.PupilActivityViewMode = PupilActivityViewModeEnum.Summary
+                        TuitionApplicant.HireViewModelCollection.PupilActivityViewMode = IPupilActivityViewModelCollection.PupilActivityViewModeEnum.Summary
                     End If
 
                     Dim ServerReply As ServerReplyContext = Await SaveDataAsync()

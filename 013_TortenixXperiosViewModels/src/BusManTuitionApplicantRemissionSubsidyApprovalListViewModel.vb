@@ -252,7 +252,7 @@ Public Class BusManTuitionApplicantRemissionSubsidyApprovalListViewModel
 
          ' Only the applicant's HireViewModel.ItemModel is tested, but the whole
          ' HireViewModelCollection is saved when it needs an update.
-         If wActivityApplicantViewModel.HireViewModel IsNot Nothing AndAlso wActivityApplicantViewModel.HireViewModel.ItemModel IsNot Nothing AndAlso wActivityApplicantViewModel.HireViewModel.ItemModel.IsUpdateRequired Then
+         If wActivityApplicantViewModel.HireViewModel IsNot Nothing AndAlso wActivityApplicantViewModel.HireViewModel.ItemModel IsNot Nothing AndAlso wActivityApplicantViewModel.HireViewModel.ItemModel.IsUpdateRequired(ObjectStateActionEnum.UpdateChildren) Then
 
             wReply = Await wActivityApplicantViewModel.HireViewModelCollection.UpdateListAsync(ObjectStateActionEnum.UpdateChildren)
             If Not wReply.Success Then Return wReply

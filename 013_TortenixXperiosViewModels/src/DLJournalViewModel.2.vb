@@ -755,7 +755,7 @@ Partial Public Class DLJournalViewModel
 		MyBase.ComplexViewModel = ComplexViewModel
 		' Only attached items join the parent's list.
 		If Attach Then Me.ParentCollection.VmList.Add(Me)
-		MyBase.ItemTypeDsc = NameOf(DLJournals)
+		MyBase.ItemTypeDsc = "DLJournals"
 		MyBase.InitialiseViewModel()
 	End Sub
 
@@ -763,80 +763,57 @@ Partial Public Class DLJournalViewModel
 
 
 	Public Overrides Async Function GetItemAsync(Optional ByVal IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
-
-		If (ItemModel IsNot Nothing) Then
-			' With a model and no dependants requested, a plain load is enough. Any dependant mask
-			' goes through the lookup view model, which must already exist.
-			If IncludeDependantsMask = 0 Then Return Await LoadDataAsync()
-			Return Await LKDLJournalViewModel.GetItemAsync(IncludeDependantsMask)
-		End If
-		Return Await LoadDataAsync()
-
-
+		' Before the first load the key comes from the lookup row the ledger list built this entry from.
+		Return Await GetItemAsync(Me.TransID, IncludeDependantsMask)
 	End Function
 
 
 	Public Overrides Async Function GetItemAsync(ByVal ID As Guid, Optional ByVal IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
-
-		' A new proxy is set only when no item model exists yet, so an already loaded item keeps
-		' its current proxy.
-		If (ItemModel Is Nothing) Then
-			MyBase.LKDataProxy = New DLJournalProxy()
+		Me.IncludeDependantsMask = IncludeDependantsMask
+		BeforeGetItem()
+		Dim Reply = Await New DLJournalProxy(UseMaster, False).GetDLJournalModelAsync(ID)
+		If Reply.Success Then
+			' A successful fetch with no entry is reported as a failure, and the current entry is kept.
+			If Reply.Model Is Nothing Then
+				Reply.ResultInformation = ""
+				Reply.Success = False
+				Reply.ErrorContext = New ErrorContext($"DLJournal with ID {ID} not found")
+				Return Reply.ToServerReplyContext
+			End If
+			ItemModel = Reply.Model
+			Await LoadLinkedTablesAsync()
+			Await AfterGetItemAsync()
+			Modified = False
 		End If
-
-		Return Await LKDLJournalViewModel.GetItemAsync(ID, IncludeDependantsMask)
-
-
+		Return Reply.ToServerReplyContext
 	End Function
 
 
 	Protected Friend Async Function GetLinkedTablesAsync() As Task(Of ServerReplyContext)
-		' The linked-table load runs through TaskRunner rather than being awaited directly.
-		Return Await TaskRunner(AddressOf LoadLinkedTablesAsync)
+		Return Await LoadLinkedTablesAsync()
 	End Function
 
 	''' <summary>
 	''' This entry has no linked tables, so the load always reports success.
 	''' </summary>
 	Protected Overrides Async Function LoadLinkedTablesAsync() As Task(Of ServerReplyContext)
-		Return New ServerReplyContext() With {.Successful = True}
+		Return New ServerReplyContext() With {.Success = True}
 	End Function
 
 
 	Public Overrides Async Function SaveDataAsync() As Task(Of ServerReplyContext)
-		' Saving is delegated entirely to the lookup view model.
-		Return Await LKDLJournalViewModel.SaveChangesAsync()
+		' Saving goes through UpdateItemAsync, which also refreshes the lookup row.
+		Return Await UpdateItemAsync()
 	End Function
 
+	''' <summary>
+	''' Reads this entry's lookup row again through the given proxy; after a failed read the
+	''' lookup keeps its old row.
+	''' </summary>
 	Public Async Function UpdateLKDataAsync(ByVal DLJournalProxy As DLJournalProxy) As Task
-		' The lookup view model is created on demand, so the update below always has a target.
 		If LKViewModel Is Nothing Then InitLookupViewModel()
-		' The caption is set before the await so that it shows while the data loads.
-		PaginationCaption = ItemProgressCaption
-
-		Await LKDLJournalViewModel.UpdateDataAsync(DLJournalProxy)
-
-		ComplexVmListNotify("PaginationCaption")
-		' Freshly loaded data is not a user edit, so the modified flag is reset.
-		Modified = False
-		' PropertyModified must run before the assignment below, while ItemModel still holds the
-		' previous model.
-		Me.PropertyModified(NameOf(ItemModel), ItemModel, LKDLJournalViewModel.LKDLJournalModel, True)
-		' From here the item model is the lookup's model object, so later edits write to it.
-		ItemModel = LKDLJournalViewModel.LKDLJournalModel
-
-		' The whole model was replaced, so every field is re-raised for bindings to reread.
-		' Labels, visibility and formatted values are not re-raised here.
-		RaisePropertyChanged("AcademicYear")
-		RaisePropertyChanged("AcademicYearTerm")
-		RaisePropertyChanged("TransDate")
-		RaisePropertyChanged("TransNo")
-		RaisePropertyChanged("TransID")
-		RaisePropertyChanged("Debtor")
-		RaisePropertyChanged("Narrative")
-		RaisePropertyChanged("TransValue")
-		RaisePropertyChanged("InvoiceTransID")
-
+		Dim Reply = Await DLJournalProxy.DLJournalLookupItemAsync(Me.TransID)
+		If Reply.Success Then LKDLJournalViewModel.LKDLJournalModel = Reply.Model
 	End Function
 
 	Protected Overrides Sub InitLookupViewModel()

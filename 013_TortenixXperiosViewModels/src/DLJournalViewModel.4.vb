@@ -808,7 +808,7 @@ Partial Public Class DLJournalViewModel
 	Public Async Function EnsureDebtor_DebtorLKLoadedAsync() As Task
 		' The task is held in a variable and then awaited, so any exception from loading surfaces
 		' to the caller of this function.
-		Dim lktask As Task = Debtor_DebtorLKAsync
+		Dim lktask As Task = LoadDebtor_DebtorLKAsync()
 		Await lktask
 	End Function
 

@@ -151,7 +151,7 @@ Public Partial Class DLJournalViewModel
         Return Await EnsureItemLoadedAsync()
     End Function
 
-    Public Overrides Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
+    Public Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
         ' Loads item 0 only when no model is held yet. Otherwise it returns a new reply
         ' without calling the server.
         If ItemModel Is Nothing Then Return Await GetItemAsync(0)
@@ -184,7 +184,7 @@ Public Partial Class DLJournalViewModel
     ''' returned. A failed before-hook skips the save, and a failed after-hook leaves the entry
     ''' saved but still marked modified, with its linked lookup data not refreshed.
     ''' </summary>
-    Public Overrides Async Function UpdateItemAsync() As Task(Of ServerReplyContext)
+    Public Async Function UpdateItemAsync() As Task(Of ServerReplyContext)
         Dim result As ServerReplyContext = Await BeforeUpdateUserCodeAsync()
         If result.Success Then
             Dim proxy As New DLJournalProxy(UseMaster, False)

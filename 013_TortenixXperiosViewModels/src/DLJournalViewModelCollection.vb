@@ -203,11 +203,10 @@ Public Class DLJournalViewModelCollection
 
       For Each LKDLJournalModel As LKDLJournalModel In LKDLJournalModelListReply.ModelList
 
-        ' When appending (ClearList False), entries whose LedgerCode is already in VmList are
+        ' When appending (ClearList False), entries whose TransID is already in VmList are
         ' skipped, so repeating a load does not duplicate rows. When the list was just cleared,
-        ' no check runs and every entry in the reply is kept. DirectCast throws if VmList holds
-        ' an item of another type.
-        If Not ClearList AndAlso VmList.Any(Function(a) DirectCast(a, DLJournalViewModel).LKDLJournalModel.LedgerCode = LKDLJournalModel.LedgerCode) Then Continue For
+        ' no check runs and every entry in the reply is kept.
+        If Not ClearList AndAlso VmList.Any(Function(a) a.TransID = LKDLJournalModel.TransID) Then Continue For
 
         Dim LKDLJournalViewModel As New LKDLJournalViewModel With {.LKDLJournalModel = LKDLJournalModel}
 
@@ -240,7 +239,7 @@ Public Class DLJournalViewModelCollection
 
       For Each LKDLJournalModel As LKDLJournalModel In LKDLJournalModelListReply.ModelList
 
-        If Not ClearList AndAlso VmList.Any(Function(a) DirectCast(a, DLJournalViewModel).LKDLJournalModel.LedgerCode = LKDLJournalModel.LedgerCode) Then Continue For
+        If Not ClearList AndAlso VmList.Any(Function(a) a.TransID = LKDLJournalModel.TransID) Then Continue For
 
         Dim LKDLJournalViewModel As New LKDLJournalViewModel With {.LKDLJournalModel = LKDLJournalModel}
 
@@ -273,7 +272,7 @@ Public Class DLJournalViewModelCollection
 
       For Each LKDLJournalModel As LKDLJournalModel In LKDLJournalModelListReply.ModelList
 
-        If Not ClearList AndAlso VmList.Any(Function(a) DirectCast(a, DLJournalViewModel).LKDLJournalModel.LedgerCode = LKDLJournalModel.LedgerCode) Then Continue For
+        If Not ClearList AndAlso VmList.Any(Function(a) a.TransID = LKDLJournalModel.TransID) Then Continue For
 
         Dim LKDLJournalViewModel As New LKDLJournalViewModel With {.LKDLJournalModel = LKDLJournalModel}
 
@@ -306,7 +305,7 @@ Public Class DLJournalViewModelCollection
 
       For Each LKDLJournalModel As LKDLJournalModel In LKDLJournalModelListReply.ModelList
 
-        If Not ClearList AndAlso VmList.Any(Function(a) DirectCast(a, DLJournalViewModel).LKDLJournalModel.LedgerCode = LKDLJournalModel.LedgerCode) Then Continue For
+        If Not ClearList AndAlso VmList.Any(Function(a) a.TransID = LKDLJournalModel.TransID) Then Continue For
 
         Dim LKDLJournalViewModel As New LKDLJournalViewModel With {.LKDLJournalModel = LKDLJournalModel}
 
@@ -377,7 +376,7 @@ Public Class DLJournalViewModelCollection
 
   ''' <summary>
   ''' Unlike the lookup loaders, these default to appending (ClearList False) and do not skip
-  ''' entries already present by LedgerCode.
+  ''' entries already present by TransID.
   ''' </summary>
   Public Async Function GetItemsByAcademicYearAsync(AcademicYear As Guid,
                                            Optional ClearList As Boolean = False) As Task(Of ServerModelListReplyContext(Of DLJournalModel))
@@ -472,7 +471,7 @@ Public Class DLJournalViewModelCollection
   End Function
 
   ''' <summary>
-  ''' Merges models supplied by a parent into this collection, updating matches by LedgerCode and
+  ''' Merges models supplied by a parent into this collection, updating matches by TransID and
   ''' creating view models for the rest.
   ''' </summary>
   Public Async Function LoadDependantListAsync(ItemList As List(Of DLJournalModel)) As Task
@@ -481,10 +480,9 @@ Public Class DLJournalViewModelCollection
 
     For Each DLJournalModel As DLJournalModel In ItemList
 
-      ' An existing item is matched on the LedgerCode of its lookup model. A match has its
-      ' ItemModel replaced in place rather than being rebuilt, so references to that view model
-      ' stay valid.
-      DLJournalViewModel = CType(VmList.Where(Function(a) CType(a, DLJournalViewModel).LKDLJournalModel.LedgerCode = DLJournalModel.LedgerCode).FirstOrDefault(), DLJournalViewModel)
+      ' An existing item is matched on its TransID. A match has its ItemModel replaced in place
+      ' rather than being rebuilt, so references to that view model stay valid.
+      DLJournalViewModel = CType(VmList.Where(Function(a) a.TransID = DLJournalModel.TransID).FirstOrDefault(), DLJournalViewModel)
 
       If DLJournalViewModel Is Nothing Then
         DLJournalViewModel = New DLJournalViewModel(Me, True, DLJournalModel, Nothing, False)

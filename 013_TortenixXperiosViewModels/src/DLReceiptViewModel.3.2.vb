@@ -54,22 +54,43 @@ Public Partial Class DLReceiptViewModel
 
 
     ''' <summary>
-    ''' The server is told which record type to return by the runtime type name of the current
-    ''' model. On error the current model is kept and the reply is returned for the caller to
-    ''' inspect. On success the model is replaced by the server copy.
+    ''' Before the first load the key comes from the lookup row the ledger list built this entry
+    ''' from.
     ''' </summary>
     Public Overrides Async Function GetItemAsync(Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
-        Dim RequestContext As New ServerRequestContext(ItemModelBase, _IncludeDependents)
+        Return Await GetItemAsync(Me.TransID, IncludeDependantsMask)
+    End Function
 
-        Dim ReplyContext = Await ViewModelProxyClient.GetServerItemAsync(ItemModelBase.GetType.Name,
-                                                                RequestContext)
-        If ReplyContext.ErrorFound Then
-            Return ReplyContext
+    Public Overrides Async Function GetItemAsync(ID As Guid, Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
+        Me.IncludeDependantsMask = IncludeDependantsMask
+        ' A Cancel on the save-changes question stops the reload, and nothing is fetched.
+        If Not Await UpdateRequiredAsync() Then Return New ServerReplyContext
+        ' Lookups load only when the item has no ParentCollection.
+        If Me.ParentCollection Is Nothing Then Me.LookupsLoaded = Await LoadLookupsAsync()
+
+        BeforeGetItem()
+        Dim result = Await (New DLReceiptProxy(UseMaster, False)).GetDLReceiptModelAsync(ID)
+        If result.Success Then
+            ' A successful call that returns no model is reported as not found, and the
+            ' current model is kept.
+            If result.Model Is Nothing Then
+                result.ResultInformation = ""
+                result.Success = False
+                result.ErrorContext = New ErrorContext($"DLReceipt with ID {ID} not found", "", "")
+                Return result.ToServerReplyContext()
+            End If
+            Me.ItemModel = result.Model
+
+            Await Me.LoadLinkedTablesAsync()
+            Await Me.AfterGetItemAsync()
+            ' Cleared last, so the freshly loaded item starts unmodified.
+            Me.Modified = False
         End If
+        Return result.ToServerReplyContext()
+    End Function
 
-        Me.ItemModelBase = ReplyContext.GetItem(Of DLReceiptModel)
-
-        Return ReplyContext
+    Protected Friend Async Function GetLinkedTablesAsync() As Task(Of ServerReplyContext)
+        Return Await LoadLinkedTablesAsync()
     End Function
 
 
@@ -236,9 +257,8 @@ Public Partial Class DLReceiptViewModel
 #Region "DLReceipt.CardTransaction(tblCardTransaction)"
 
     ''' <summary>
-    ''' This runs only while a card transaction key is set. After the lookup data arrives,
-    ''' CheckChangeTriggers runs so that properties depending on the card transaction
-    ''' re-evaluate.
+    ''' This runs only while a card transaction key is set; the loader reuses the cached lookup
+    ''' while its ID matches CardTransaction.
     ''' </summary>
     Public Async Function EnsureCardTransaction_CardTransactionLKLoadedAsync() As Task
 
@@ -249,11 +269,7 @@ Public Partial Class DLReceiptViewModel
             'for a value until it {the Lookup at this.CardTransaction ) is filled,
             'after which no further calls are made.
 
-            Await Task.Run(Async Function()
-                               Await CardTransactionViewModel.GetLookupData(Me, Result, New LookupServerRequestContext(Me.AcademicYear, m_CardTransaction_CardTransactionLK.AcademicYear, TortenixXperiosApp))
-                               Await CheckChangeTriggers()
-                           End Function
-                           )
+            Await GetCardTransaction_CardTransactionLKAsync()
 
         End If
 

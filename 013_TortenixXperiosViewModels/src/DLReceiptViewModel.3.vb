@@ -5,18 +5,15 @@ Imports Tortenix.Xperios.DataProxy
 Partial Public Class DLReceiptViewModel
 
     Public Async Function UpdateLKDataAsync(DLReceiptProxy As DLReceiptProxy) As Task
-        ' This copies into the existing lookup model instead of replacing the reference. It relies
-        ' on LKViewModel and its LKDLReceiptModel already existing, which InitLookupViewModel
-        ' provides.
-        Me.LKViewModel.LKDLReceiptModel.CopyFrom(DLReceiptProxy.LKDLReceiptModel)
-        ' The copy above is synchronous. Awaiting a completed task returns at once and only keeps
-        ' the Task-returning signature.
-        Await Task.CompletedTask
+        ' Reads this receipt's lookup row again through the given proxy; after a failed read the
+        ' lookup keeps its old row.
+        If Me.LKDLReceiptViewModel Is Nothing Then Me.InitLookupViewModel()
+        Dim Reply = Await DLReceiptProxy.DLReceiptLookupItemAsync(Me.TransID)
+        If Reply.Success Then Me.LKDLReceiptViewModel.LKDLReceiptModel = Reply.Model
     End Function
 
     Protected Overrides Sub InitLookupViewModel()
-        ' The lookup view model starts with an empty model, so UpdateLKDataAsync always has an
-        ' instance to copy into.
+        ' The lookup view model starts with an empty model until its row is read.
         Dim lookupVM As New LKDLReceiptViewModel With {
             .LKDLReceiptModel = New LKDLReceiptModel
             }

@@ -577,18 +577,20 @@ Partial Public Class DLReceiptViewModel
 
 
     ''' <summary>
-    ''' Ensure the DebtorLK is loaded for the Receipt's ContactLedger
+    ''' The lookup is fetched again only when no debtor lookup is held or its ID differs from
+    ''' Debtor. On failure the previous lookup stays in place.
     ''' </summary>
     Public Async Function EnsureDebtor_DebtorLKLoadedAsync() As System.Threading.Tasks.Task
-        ' This check must come before the load, because the load is called on the contact
-        ' ledger itself.
-        If Me.ContactLedgerLK Is Nothing Then Throw New dlException("contact ledger is not set.")
-        Await Me.ContactLedgerLK.EnsureDebtorLKLoadedAsync
-
-        ' The load can finish without a debtor being linked. So the link is checked again
-        ' afterwards and reported as a separate error from a missing ledger.
-        If Me.ContactLedgerLK.DebtorLK Is Nothing Then Throw New dlException("debtor is not linked to contact ledger.")
-
+        If Me.m_Debtor_DebtorLK IsNot Nothing AndAlso (Me.m_Debtor_DebtorLK.ID = Me.Debtor) Then Return
+        Dim ItemReply = Await New Tortenix.Xperios.DataProxy.DebtorProxy(Me.UseMaster, False).DebtorLookupItemAsync(Me.Debtor)
+        If ItemReply.Success Then
+            Me.m_Debtor_DebtorLK = New LKDebtorViewModel With {.LKDebtorModel = ItemReply.Model}
+            Me.RaisePropertyChanged("Debtor_DebtorLK")
+            Me.RaisePropertyChanged("Debtor_DisplayName")
+            Me.LookupPopulated("Debtor_DebtorLK")
+        Else
+            BaseViewModel.DisplayErrorMessage("Lookup Debtor", ItemReply.ErrorContext, Nothing)
+        End If
     End Function
 
     <VSEditor("tblDebtor", "AccountNo", MaxLength:=30)>

@@ -265,7 +265,7 @@ Public MustInherit Class DialogViewModel
                     Return New CommandReplyContext(True)
                 End If
                 If (Await Me.OKToExitAsync) Then
-                    Me.CloseAction()
+                    Me.CloseAction.Invoke()
                 End If
 
             Case "SaveRecord"
@@ -277,7 +277,7 @@ Public MustInherit Class DialogViewModel
                 If (Me.Modified) Then
                     ReplyContext = Await Me.OKToSaveAsync()
                     If (ReplyContext.Success) Then
-                        Me.SaveAction()
+                        Me.SaveAction.Invoke()
                     Else
                         BaseViewModel.DisplayErrorMessage("Save", ReplyContext.ErrorContext, True, Nothing)
                     End If
@@ -291,7 +291,7 @@ Public MustInherit Class DialogViewModel
                 ' nothing changed.
                 ReplyContext = Await Me.OKToSaveAsync()
                 If (ReplyContext.Success) Then
-                    Me.SaveAction()
+                    Me.SaveAction.Invoke()
                 Else
                     BaseViewModel.DisplayErrorMessage("Select Item", ReplyContext.ErrorContext, True, Nothing)
                 End If
@@ -318,14 +318,14 @@ Public MustInherit Class DialogViewModel
             End If
             Return True
         End If
-        Dim reply As MessageBoxResult
+        Dim reply As Integer
         If (Me.Modified) Then
-            reply = CType(Question("Exit Dialog", "Would you like to save changes?", True), MessageBoxResult)
+            reply = Question("Exit Dialog", "Would you like to save changes?", True)
             ' Cancel keeps the dialog open with its changes intact.
-            If (reply = MessageBoxResult.Cancel) Then
+            If (reply = -1) Then
                 Return False
             End If
-            If (reply = MessageBoxResult.Yes) Then
+            If (reply = 1) Then
                 Dim RepplyContext As ServerReplyContext = Await Me.OKToSaveAsync()
 
                 If RepplyContext.Success Then

@@ -54,6 +54,21 @@ Partial Public Class DiaryViewModelCollection
         DisplayContainerViewModel.FlyinPanelShow = False
     End Sub
 
+    ''' <summary>
+    ''' Writes the edit fly-in's values back onto the diary entry, the reverse of
+    ''' EditDiaryInfoViewModel.InitEdit, and closes the fly-in.
+    ''' </summary>
+    Private Sub SaveAddDiaryEntry()
+        Dim Entry As DiaryViewModel = EditDiaryInfoViewModel.SelectedActivity
+        Entry.Duration = EditDiaryInfoViewModel.Duration
+        ' ScheduledTime holds the local time of day only; the entry keeps its date and is held as UTC.
+        If EditDiaryInfoViewModel.ScheduledTime.HasValue AndAlso Entry.StartDateTime.HasValue Then
+            Entry.StartDateTime = DateTime.SpecifyKind(Entry.StartDateTime.Value, DateTimeKind.Utc).ToLocalTime().Date.Add(EditDiaryInfoViewModel.ScheduledTime.Value.TimeOfDay).ToUniversalTime()
+        End If
+        Entry.TaskResult = EditDiaryInfoViewModel.LKTaskResultViewModel?.ID
+        CloseAddDiaryEntry()
+    End Sub
+
 
 #End Region
 

@@ -22,7 +22,7 @@ Partial Public Class DiscountCodeViewModel
 
             Case "ActivityPlan"
                 Return If(ServiceType_IsChecked,
-                    If(ServiceType_ServiceTypeCategory = ServiceTypeCategoryEnum.ActivityPlan,
+                    If(ServiceType_ServiceTypeCategory = ServiceTypeCategoryEnum.Activity,
                     TortenixCoreEnums.CheckVisibilityEnum.OK, TortenixCoreEnums.CheckVisibilityEnum.Hidden),
                     TortenixCoreEnums.CheckVisibilityEnum.Hidden)
 
@@ -167,7 +167,7 @@ Partial Public Class DiscountCodeViewModel
 
         ' When the call fails, LKDiscountCodeModel keeps its previous value.
         If result.Success Then
-            LKViewModel.LKDiscountCodeModel = result.Model
+            LKDiscountCodeViewModel.LKDiscountCodeModel = result.Model
             Await LoadLookupsAsync()
         End If
 

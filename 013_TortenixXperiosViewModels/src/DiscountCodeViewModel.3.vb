@@ -827,8 +827,8 @@ Partial Public Class DiscountCodeViewModel
                 ' The Integer is compared with the enum members by their underlying values. A
                 ' value that matches neither member gives an empty string.
                 Select Case Audition_EvidenceRequired
-                    Case TortenixDBEnums.EvidenceRequiredEnum.NotRequired : Return "Not Required"
-                    Case TortenixDBEnums.EvidenceRequiredEnum.WithApplication : Return "With Application"
+                    Case AuditionModel.EvidenceRequiredEnum.No : Return "Not Required"
+                    Case AuditionModel.EvidenceRequiredEnum.WithApplication : Return "With Application"
                     Case Else : Return ""
                 End Select
             End If
@@ -855,7 +855,7 @@ Partial Public Class DiscountCodeViewModel
                     If Me.ViewMode = ModeEnum.View Then
                         ' In view mode this field is hidden when it equals NotRequired, so only
                         ' the other settings are shown.
-                        Return If(Audition_EvidenceRequired = TortenixDBEnums.EvidenceRequiredEnum.NotRequired, False, True)
+                        Return If(Audition_EvidenceRequired = AuditionModel.EvidenceRequiredEnum.No, False, True)
                     End If
                     Return True
                 Case Else : Return False

@@ -343,12 +343,12 @@ Partial Public Class DiscountCodeViewModel
     Public ReadOnly Property EventID_EvidenceRequired As Integer
         Get
             If Bootstrapper.IsDesignMode Then
-                Return EventEvidenceTypesEnum.NotRequired
+                Return EventModel.EvidenceRequiredEnum.No
             Else
                 Dim eventIDLK As LKEventViewModel = Me.EventID_EventLK
                 If eventIDLK Is Nothing Then
                     ' Returning Nothing from an Integer property yields 0. Whatever
-                    ' EventEvidenceTypesEnum member 0 matches decides the Create-mode visibility
+                    ' EvidenceRequiredEnum member 0 matches decides the Create-mode visibility
                     ' and the formatted text for a missing event.
                     Return Nothing
                 Else
@@ -372,11 +372,11 @@ Partial Public Class DiscountCodeViewModel
                 ' below are fixed English strings and are not passed through XperiosLanguage the
                 ' way labels are.
                 Select Case EventID_EvidenceRequired
-                    Case EventEvidenceTypesEnum.NotRequired
+                    Case EventModel.EvidenceRequiredEnum.No
                         Return "Not Required"
-                    Case EventEvidenceTypesEnum.WithApplication
+                    Case EventModel.EvidenceRequiredEnum.WithApplication
                         Return "With Application"
-                    Case EventEvidenceTypesEnum.AfterApplicationApproval
+                    Case EventModel.EvidenceRequiredEnum.AfterApplication
                         Return "After Application"
                 End Select
                 ' Any value not matched above yields an empty string rather than an error.
@@ -420,7 +420,7 @@ Partial Public Class DiscountCodeViewModel
                         Case TortenixCoreEnums.RecordEditModeEnum.Create
                             ' In Create mode NotRequired counts as empty, so the field hides until
                             ' some form of evidence is asked for.
-                            If EventID_EvidenceRequired = EventEvidenceTypesEnum.NotRequired Then Return False Else Return True
+                            If EventID_EvidenceRequired = EventModel.EvidenceRequiredEnum.No Then Return False Else Return True
                         Case Else
                             Return True
                     End Select

@@ -14,4 +14,8 @@ Partial Public Class EventDelegateViewModel
     End Sub
 
 
+    Private Async Sub LoadEventEvidence()
+        Dim _sr = Await LoadLookupEventEvidenceAsync()
+    End Sub
+
 End Class

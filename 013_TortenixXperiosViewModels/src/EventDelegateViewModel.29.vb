@@ -26,10 +26,6 @@ Public Partial Class EventDelegateViewModel
         ParentCollection.ContactLedgerViewModelCollection.CurrentListViewModel = RelatedInvoices.FirstOrDefault
     End Sub
 
-    Private Async Sub LoadEventEvidence()
-        Dim _sr = Await LoadLookupEventEvidenceAsync()
-    End Sub
-
     Private Async Sub LoadJournal()
         ' The journal belongs to the booker if set, otherwise the debtor, otherwise the pupil.
         Await ProcessLoadJournalAsync(If(Booker, If(Debtor, PupilID)).Value)

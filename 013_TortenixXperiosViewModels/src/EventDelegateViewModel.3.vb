@@ -823,4 +823,121 @@ Partial Public Class EventDelegateViewModel
 
 #End Region
 
+#Region "Pupil activity members"
+
+    ''' <summary>
+    ''' Same three status codes as the other pupil activities: active, change requested and leave requested.
+    ''' </summary>
+    Public Overrides Function AllowWithdrawal() As Boolean
+        Return (Status = "A" OrElse Status = "M" OrElse Status = "R")
+    End Function
+
+    Public Overrides ReadOnly Property StatusIcon As String
+        Get
+            Return "TransferNone"
+        End Get
+    End Property
+
+    Public Overrides ReadOnly Property StatusIconColor As TortenixCoreEnums.StandardColoursEnum
+        Get
+            ' Status A with a finish date counts as withdrawn and shares Cyan with cancelled (C); keep in
+            ' step with StatusIconToolTip.
+            Select Case Me.Status
+                Case "A"
+                    If Me.FinishDate.HasValue Then
+                        Return TortenixCoreEnums.StandardColoursEnum.Cyan
+                    Else
+                        Return TortenixCoreEnums.StandardColoursEnum.Blue
+                    End If
+                Case "C"
+                    Return TortenixCoreEnums.StandardColoursEnum.Cyan
+                Case "M", "R"
+                    Return TortenixCoreEnums.StandardColoursEnum.Yellow
+                Case Else
+                    Return TortenixCoreEnums.StandardColoursEnum.Blue
+            End Select
+        End Get
+    End Property
+
+    Public Overrides ReadOnly Property StatusIconToolTip As String
+        Get
+            Select Case Me.Status
+                Case "A"
+                    If Me.FinishDate.HasValue Then
+                        Return "Withdrawn"
+                    Else
+                        Return "Active"
+                    End If
+                Case "C"
+                    Return "Cancelled"
+                Case "M"
+                    Return "Modification Requested"
+                Case "R"
+                    Return "Requested Cancellation"
+                Case Else
+                    Return String.Empty
+            End Select
+        End Get
+    End Property
+
+    Public Overrides ReadOnly Property ActivityDsc As String
+        Get
+            ' Under an event parent the description is empty; elsewhere it is the event's description.
+            If Me.ParentCollection IsNot Nothing AndAlso Me.ParentCollection.ParentViewModelIsEvent Then
+                Return ""
+            End If
+            Return Me.LKEventDelegateViewModel?.EventDsc
+        End Get
+    End Property
+
+    Public Overrides ReadOnly Property ActivityDate As Date
+        Get
+            ' Each status picks its own date: C the finish date, R the leave request date, M the change
+            ' request date; any other status the application date.
+            Select Case Me.Status
+                Case "C"
+                    Return Me.FinishDate.Value
+                Case "R"
+                    Return Me.LeaveRequestDate.Value
+                Case "M"
+                    Return Me.ChangeRequestDate.Value
+                Case Else
+                    Return Me.ApplicationDateTime
+            End Select
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' The delegate's service type is its event's, looked up in the service types the collection (or this
+    ''' view model) holds.
+    ''' </summary>
+    Protected Friend Overrides ReadOnly Property LKServiceTypeViewModel As LKServiceTypeViewModel
+        Get
+            Dim List As List(Of LKServiceTypeViewModel) = If(ParentCollection IsNot Nothing, ParentCollection.ServiceTypeLK, ServiceTypeLK)
+            If List Is Nothing Then Return Nothing
+            Return List.FirstOrDefault(Function(x) x.ID = EventID_ServiceType)
+        End Get
+    End Property
+
+    Protected Friend Overrides Async Function CalculateValuesAsync(AcademicYearTerm As Guid?) As Task(Of ServerObjectReplyContext(Of CalculationOutput))
+        Dim ServerReply As New ServerObjectReplyContext(Of CalculationOutput)
+        Return ServerReply
+    End Function
+
+    Public Overrides Async Function EnsurePupilActivityItemLoadedAsync() As Task(Of ServerReplyContext)
+        ' An item that is already loaded returns a new reply without a server call.
+        If Me.ItemModel IsNot Nothing Then
+            Return New ServerReplyContext
+        End If
+        Dim ServerReply = Await EnsureItemLoadedAsync()
+        If ServerReply.Success = False Then
+            DisplayErrorMessage("LoadAsync Event Delegate", ServerReply.ErrorContext)
+        Else
+            Await ParentCollection.LoadLookupsAsync
+        End If
+        Return ServerReply
+    End Function
+
+#End Region
+
 End Class

@@ -42,6 +42,10 @@ Partial Public Class EventDelegateViewModel
         Return src.ToServerReplyContext()
     End Function
 
+    Protected Friend Async Function GetLinkedTablesAsync() As Task(Of ServerReplyContext)
+        Return Await LoadLinkedTablesAsync()
+    End Function
+
     Public Overrides Sub BeforeGetItem()
         MyBase.BeforeGetItem()
     End Sub

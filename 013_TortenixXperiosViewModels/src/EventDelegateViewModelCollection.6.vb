@@ -24,11 +24,11 @@ Partial Public Class EventDelegateViewModelCollection
 
         ' Each incoming model is matched to an existing view model by ID. A match gets the new
         ' model swapped in, and a missing one gets a new view model. Every entry in VmList must
-        ' hold an EventDelegateModel, or TryCast yields Nothing and reading ID throws.
+        ' be an EventDelegateViewModel, or the cast throws.
         For Each ItemModel In ItemList
             'ViewModelID = ModelID?
             Dim vm As EventDelegateViewModel =
-                VmList.Where(Function(c) TryCast(c.GetVmModel, EventDelegateModel).EventDelegate = ItemModel.EventDelegate).FirstOrDefault
+                VmList.Where(Function(c) DirectCast(c, EventDelegateViewModel).EventDelegate = ItemModel.EventDelegate).FirstOrDefault
 
             If vm Is Nothing Then
                 vm = New EventDelegateViewModel(Me, True, ItemModel, Nothing, False)

@@ -11,7 +11,7 @@ Partial Public Class EventViewModel
     Public Overrides Async Function AfterUpdateProcessUserCodeAsync() As Task(Of ServerReplyContext)
 
         'Process
-        Dim returnContext As ServerReplyContext = Await Me.UpdateAllChildCollectionsAsync()
+        Dim returnContext As ServerReplyContext = Await MyBase.AfterUpdateProcessUserCodeAsync()
 
         'Check Status
         If Not returnContext.Success Then Return returnContext
@@ -82,7 +82,7 @@ Partial Public Class EventViewModel
 
         ' Record-level commands take priority. Only unhandled commands fall through, in order, to
         ' extras, attendees, ledger and then plans.
-        Dim returnContext As CommandReplyContext = Await Me.ProcessRecordCommandAsync(Param)
+        Dim returnContext As CommandReplyContext = Await MyBase.ProcessCommandAsync(Param)
         If returnContext.CommandProcessed Then Return returnContext
 
         ' Check for event extras commands (AddExtra / DeleteExtra from EventExtrasPage)

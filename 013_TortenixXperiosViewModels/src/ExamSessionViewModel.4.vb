@@ -8,6 +8,10 @@ Partial Public Class ExamSessionViewModel
 
 #Region "Superclass Constructors"
 
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
     ''' <summary>
     ''' Builds the view model for one exam session record and attaches it to its root and parent
     ''' before initialising.

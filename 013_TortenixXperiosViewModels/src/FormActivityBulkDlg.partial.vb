@@ -21,7 +21,7 @@ Partial Public MustInherit Class PupilActivityViewModel
             ' first.
             Await LoadLookupDLInvoiceAsync()
 
-            ActivityFinanceViewModel.DLInvoiceLineViewModel = ParentCollection.ContactLedgerViewModelCollection.VmList.Where(Function(vm) CType(vm.VmModelID, DLInvoiceLineID) = InvoiceLineID.Value).FirstOrDefault
+            ActivityFinanceViewModel.DLInvoiceLineViewModel = ParentCollection.ContactLedgerViewModelCollection.VmList.Where(Function(vm) vm.ID = InvoiceLineID.Value).FirstOrDefault
             ActivityFinanceViewModel.DLInvoiceViewModel = ActivityFinanceViewModel.DLInvoiceLineViewModel.DLInvoiceViewModel
         Else
             Dim CalculateValuesReply As ServerObjectReplyContext(Of CalculationOutput) = Await CalculateValuesAsync(AcademicYearTerm)
@@ -51,7 +51,7 @@ Partial Public MustInherit Class PupilActivityViewModel
             Await ParentCollection.ContactLedgerViewModelCollection.LoadLookupsAsync
 
             If Me.DepositInvoiceTransID.HasValue Then
-                Dim DepositDLInvoiceViewModel = CType(ParentCollection.ContactLedgerViewModelCollection.VmList.Where(Function(vm) CType(vm.VmModelID, DLInvoiceID) = Me.DepositInvoiceTransID).FirstOrDefault, DLInvoiceViewModel)
+                Dim DepositDLInvoiceViewModel = CType(ParentCollection.ContactLedgerViewModelCollection.VmList.Where(Function(vm) vm.ID = Me.DepositInvoiceTransID).FirstOrDefault, DLInvoiceViewModel)
 
                 ' Goes to the server only when the collection has no view model for this invoice.
                 If DepositDLInvoiceViewModel Is Nothing Then
@@ -74,7 +74,7 @@ Partial Public MustInherit Class PupilActivityViewModel
             End If
 
             If Me.InvoiceTransID.HasValue Then
-                Dim FeeDLInvoiceViewModel = CType(ParentCollection.ContactLedgerViewModelCollection.VmList.Where(Function(vm) CType(vm.VmModelID, DLInvoiceID) = Me.InvoiceTransID).FirstOrDefault, DLInvoiceViewModel)
+                Dim FeeDLInvoiceViewModel = CType(ParentCollection.ContactLedgerViewModelCollection.VmList.Where(Function(vm) vm.ID = Me.InvoiceTransID).FirstOrDefault, DLInvoiceViewModel)
 
                 If FeeDLInvoiceViewModel Is Nothing Then
 
@@ -106,12 +106,12 @@ Partial Public MustInherit Class PupilActivityViewModel
 
                     If GetInvoiceTransIDReply.Success Then
 
-                        For Each ID In GetInvoiceTransIDReply.ObjectList
-                            Dim RelatedDLInvoiceViewModel = CType(ParentCollection.ContactLedgerViewModelCollection.VmList.Where(Function(vm) CType(vm.VmModelID, DLInvoiceID) = ID).FirstOrDefault, DLInvoiceViewModel)
+                        For Each RelatedID In GetInvoiceTransIDReply.ObjectList
+                            Dim RelatedDLInvoiceViewModel = CType(ParentCollection.ContactLedgerViewModelCollection.VmList.Where(Function(vm) vm.ID = RelatedID).FirstOrDefault, DLInvoiceViewModel)
 
                             If RelatedDLInvoiceViewModel Is Nothing Then
 
-                                Dim DLInvoiceLookupReply As ServerLKModelReplyContext(Of LKDLInvoiceModel) = Await ProxyInstance.DLInvoiceLookupItemAsync(ID)
+                                Dim DLInvoiceLookupReply As ServerLKModelReplyContext(Of LKDLInvoiceModel) = Await ProxyInstance.DLInvoiceLookupItemAsync(RelatedID)
 
                                 If DLInvoiceLookupReply.Success Then
                                     Dim DLInvoiceModel = DLInvoiceLookupReply.Model

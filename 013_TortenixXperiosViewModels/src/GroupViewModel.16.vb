@@ -67,7 +67,7 @@ Partial Public Class GroupViewModel
     End If
 
 
-    If Me.ServiceType_ServiceTypeCategory <> CourseTypeCategoryEnum.Group Then
+    If Me.ServiceType_ServiceTypeCategory <> ServiceTypeModel.ServiceTypeCategoryEnum.Group Then
 
       _ser.SetError("Save Group", "Please select a Service Type with an Group Category Type", "")
 

@@ -23,8 +23,8 @@ Partial Public Class GroupViewModel
         Dim l_ServerMsg As ServerReplyContext
         Dim l_ServerReply As ServerReplyContext
 
-        ' If the concurrency step fails, its reply is returned and no list is touched.
-        l_ServerReply = Await FixOptimisticConcurrency()
+        ' The base step runs first; if it fails, its reply is returned and no list is touched.
+        l_ServerReply = Await MyBase.AfterUpdateProcessUserCodeAsync()
 
         If l_ServerReply.Success Then
 
@@ -123,7 +123,7 @@ Partial Public Class GroupViewModel
 
         Dim l_ServerMsg As CommandReplyContext
 
-        l_ServerMsg = Await ProcessCollectionCommandAsync(Param)
+        l_ServerMsg = Await MyBase.ProcessCommandAsync(Param)
 
         ' Collection-level commands take precedence over every child list.
         If l_ServerMsg.CommandProcessed Then Return l_ServerMsg

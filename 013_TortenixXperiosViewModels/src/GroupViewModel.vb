@@ -198,7 +198,7 @@ Partial Public Class GroupViewModel
                     Select Case ViewMode
                         ' In read-only view an empty field is hidden. In every other mode it stays
                         ' visible so it can be filled in.
-                        Case IViewModel.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             If ActivityLevel Is Nothing Then
                                 Return False
                             Else
@@ -301,7 +301,7 @@ Partial Public Class GroupViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case IViewModel.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             If ActivityRate Is Nothing Then
                                 Return False
                             Else
@@ -400,7 +400,7 @@ Partial Public Class GroupViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case IViewModel.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             If ActivitySection Is Nothing Then
                                 Return False
                             Else
@@ -500,7 +500,7 @@ Partial Public Class GroupViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case IViewModel.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             If AdditionalInformationForm Is Nothing Then
                                 Return False
                             Else
@@ -578,7 +578,7 @@ Partial Public Class GroupViewModel
                     Select Case ViewMode
                         ' Unlike the Guid fields, the age fields stay visible in view mode even at
                         ' 0, because a Byte always has a value.
-                        Case IViewModel.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             Return True
                         Case Else
                             Return True
@@ -648,7 +648,7 @@ Partial Public Class GroupViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case ViewMode
-                        Case IViewModel.ViewModeEnum.View
+                        Case TortenixCoreEnums.ViewModeEnum.View
                             Return True
                         Case Else
                             Return True

@@ -2238,7 +2238,7 @@ Partial Public Class LibraryItemViewModel
                     ' The slide show reads URI2. The other three commands start from URI.
                     If CStr(Param) = "PlaySlideShow" Then LibURI = URI2
                     If LibraryItemType = 2 Then
-                        Using Proxy As New DataProxy.AzureBlobManagerProxy()
+                        Using Proxy As New AzureBlobManagerProxy()
                             Dim FileName As String = LibraryItem.ToString
                             Dim CustomerFolder As String = XperiosViewModel.CurrentCustomerModel.CustomerNo.ToString
                             ' Shared items live in the folder for customer number 100001, not in
@@ -2337,7 +2337,7 @@ Partial Public Class LibraryItemViewModel
                     ' link is fetched in the background, and DownloadURL is raised again when it
                     ' arrives.
                     Task.Run(Async Function()
-                                 Using Proxy As New DataProxy.AzureBlobManagerProxy()
+                                 Using Proxy As New AzureBlobManagerProxy()
                                      Dim ServerReply As ServerURIReplyContext = Await Proxy.GetContainerSecureURIAsync(DataEnums.AzureStoreAccountEnum.TortenixCustomer, XperiosViewModel.CurrentCustomerModel.CustomerNo.ToString, "Resources", LibraryItem.ToString, 60)
                                      If ServerReply.Success Then
                                          m_DownLoadURL = ServerReply.URI.ToString

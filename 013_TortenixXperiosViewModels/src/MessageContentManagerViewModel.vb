@@ -502,11 +502,11 @@ Public Class MessageContentManagerViewModel
 
             Case LKMessageContentTemplateViewModelCollection.UsageEnum.SystemSettings
 
-                Await LKMessageContentTemplateViewModelCollection.LoadMasterLookupItemsAsync("Share=1 and OverrideType=" & MessageContentTemplateModel.OverrideTypeEnum.Override)
+                Await LKMessageContentTemplateViewModelCollection.LoadMasterLookupItemsAsync("Share=1 and OverrideType=" & MessageContentTemplateModel.OverrideTypeEnum.OverrideSystem)
 
             Case LKMessageContentTemplateViewModelCollection.UsageEnum.ServiceType
 
-                Await LKMessageContentTemplateViewModelCollection.LoadMasterLookupItemsAsync("Share=1 and OverrideType=" & MessageContentTemplateModel.OverrideTypeEnum.OverrideAll)
+                Await LKMessageContentTemplateViewModelCollection.LoadMasterLookupItemsAsync("Share=1 and OverrideType=" & MessageContentTemplateModel.OverrideTypeEnum.OverrideServiceType)
 
         End Select
 
@@ -547,11 +547,11 @@ Public Class MessageContentManagerViewModel
 
             Select Case Answer
 
-                Case MessageBoxResult.Cancel
+                Case -1 'Cancel
 
                     Return False
 
-                Case MessageBoxResult.Yes
+                Case 1 'Yes
 
                     Dim ReplyContext As ServerReplyContext = Await SaveDataAsync()
 

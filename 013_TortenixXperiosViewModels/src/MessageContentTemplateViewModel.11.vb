@@ -55,17 +55,6 @@ Partial Public Class MessageContentTemplateViewModel
     Return True
   End Function
 
-  Public Overrides Async Function SetDefaultsAsync() As Task(Of Boolean)
-
-    Me.OverrideType = MessageContentTemplateOverrideType.Normal
-    Me.Share = False
-    Me.MessageContentCategory = MessageContentTemplateCategory.Message
-    Me.MessageContentType = Models.MessageContentType.NOTU
-
-    Return Await Me.SetDefaultsCompletedAsync()
-
-  End Function
-
   Public Overrides Async Function OKToSaveAsync() As Task(Of ServerReplyContext)
 
     ' In VB, Nothing = "" is True, so this catches unset values too.
@@ -99,8 +88,8 @@ Partial Public Class MessageContentTemplateViewModel
 
     If MyBase.ItemModel Is Nothing OrElse
       Not MyBase.ItemModel.IsDeleted Then
-      ' Tag checks only apply to shared templates or the NOTU type.
-      If Me.Share OrElse Me.MessageContentType = Models.MessageContentType.NOTU Then
+      ' Tag checks only apply to shared templates or the Notification type.
+      If Me.Share OrElse Me.MessageContentType = MessageContentTemplateModel.MessageContentTypeEnum.Notification Then
 
         'Preflight Substitution Tags
         Dim _TagList As New List(Of String)
@@ -154,7 +143,7 @@ Partial Public Class MessageContentTemplateViewModel
         Next
       End If
     End If
-    Return Await Me.OKToSaveCompletedAsync()
+    Return Await MyBase.OKToSaveAsync()
   End Function
 
 End Class

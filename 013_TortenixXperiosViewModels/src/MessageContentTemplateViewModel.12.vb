@@ -60,4 +60,11 @@ Partial Public Class MessageContentTemplateViewModel
 
     End Function
 
+    ''' <summary>
+    ''' Closes the email preview fly-in.
+    ''' </summary>
+    Private Sub CloseWorkspaceAction()
+        Me.DisplayContainerViewModel.FlyinPanelShow = False
+    End Sub
+
 End Class

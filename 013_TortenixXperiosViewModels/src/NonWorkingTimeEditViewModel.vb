@@ -374,4 +374,18 @@ Public Class NonWorkingTimeEditViewModel
         NonWorkingTimeViewModelCollection.RootViewModel.Modified = True
         CloseAction.Invoke()
     End Function
+
+    ''' <summary>
+    ''' The dialog's SaveAction, run once OKToSaveAsync has passed: writes the edit into the list
+    ''' item and closes, leaving the root to persist it, as DeleteAsync does.
+    ''' </summary>
+    Public Async Function ProcessDataSaveAsync() As Task
+        Dim ServerReplyContext As ServerReplyContext = Await SaveDataAsync()
+        If Not ServerReplyContext.Success Then
+            BaseViewModel.DisplayErrorMessage("Save", ServerReplyContext.ErrorContext, True, Nothing)
+            Return
+        End If
+        NonWorkingTimeViewModelCollection.RootViewModel.Modified = True
+        CloseAction.Invoke()
+    End Function
 End Class

@@ -128,4 +128,20 @@ Partial Public Class NonWorkingTimeViewModel
   End Function
 #End Region
 
+#Region "Save Filters"
+  ''' <summary>
+  ''' Whether the collection's UpdateListAsync sends this item under ObjectStateAction.
+  ''' </summary>
+  Public Function CanSaveOnDataEntry(ObjectStateAction As DataEnums.ObjectStateActionEnum) As Boolean
+    Return ItemModelBase IsNot Nothing AndAlso ItemModelBase.IsUpdateRequired(ObjectStateAction)
+  End Function
+
+  ''' <summary>
+  ''' Whether the item's changes are accepted after the save: the same items that were sent.
+  ''' </summary>
+  Public Function CanSaveAfterDataEntry(ObjectStateAction As DataEnums.ObjectStateActionEnum) As Boolean
+    Return CanSaveOnDataEntry(ObjectStateAction)
+  End Function
+#End Region
+
 End Class

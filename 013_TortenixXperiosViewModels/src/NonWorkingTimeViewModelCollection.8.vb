@@ -36,7 +36,7 @@ Partial Public Class NonWorkingTimeViewModelCollection
                 ' Raised after the lookup is assigned so bound lists and display names refresh
                 ' against the new values.
                 RaisePropertyChanged(NameOf(AvailableAcademicYearLK))
-                RaisePropertyChanged(NameOf(AcademicYear_DisplayName))
+                RaisePropertyChanged("AcademicYear_DisplayName")
 
                 Dim leaveTypeReply As ServerLKModelListReplyContext(Of LKLeaveTypeModel) = Await New LeaveTypeProxy(UseMaster, False).LeaveTypeLookupAsync("")
                 Dim leaveTypeList As New List(Of LKLeaveTypeViewModel)
@@ -54,7 +54,7 @@ Partial Public Class NonWorkingTimeViewModelCollection
                     LeaveTypeLK = New List(Of LKLeaveTypeViewModel)
                 End If
                 RaisePropertyChanged(NameOf(AvailableLeaveTypeLK))
-                RaisePropertyChanged(NameOf(LeaveType_DisplayName))
+                RaisePropertyChanged("LeaveType_DisplayName")
 
                 Dim serviceTypeReply As ServerLKModelListReplyContext(Of LKServiceTypeModel) = Await New ServiceTypeProxy(UseMaster, False).ServiceTypeLookupAsync("")
                 Dim serviceTypeList As New List(Of LKServiceTypeViewModel)
@@ -72,7 +72,7 @@ Partial Public Class NonWorkingTimeViewModelCollection
                     ServiceTypeLK = New List(Of LKServiceTypeViewModel)
                 End If
                 RaisePropertyChanged(NameOf(AvailableServiceTypeLK))
-                RaisePropertyChanged(NameOf(ServiceType_DisplayName))
+                RaisePropertyChanged("ServiceType_DisplayName")
 
             End If
 

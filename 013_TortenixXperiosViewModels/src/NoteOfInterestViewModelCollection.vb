@@ -321,7 +321,7 @@ Public Class NoteOfInterestViewModelCollection
                 .LKNoteOfInterestModel = ServerLKResponse.Model
             }
 
-            Dim ItemViewModel As New NoteOfInterestViewModel(Me, True, , ParentViewModel)
+            Dim ItemViewModel As New NoteOfInterestViewModel(Me, True, Nothing, ParentViewModel)
             Await ItemViewModel.InitialiseDataloadAsync()
 
             ServerReply.ReplyObject = ItemViewModel
@@ -348,7 +348,7 @@ Public Class NoteOfInterestViewModelCollection
 
             ' Populate the ViewModelList
             For Each Model In ServerLKListResponse.ModelList
-                Await New NoteOfInterestViewModel(Me, True, , New LKNoteOfInterestViewModel With {
+                Await New NoteOfInterestViewModel(Me, True, Nothing, New LKNoteOfInterestViewModel With {
                     .LKNoteOfInterestModel = Model}).InitialiseDataloadAsync
             Next
 
@@ -374,7 +374,7 @@ Public Class NoteOfInterestViewModelCollection
                 ' NoteOfInterest is not listed twice. When clearing, no check is made because
                 ' the list was just emptied.
                 If ClearList = False AndAlso VmList.Any(Function(x) x.NoteOfInterest = Model.NoteOfInterest) Then Continue For
-                Await New NoteOfInterestViewModel(Me, True, , New LKNoteOfInterestViewModel With {
+                Await New NoteOfInterestViewModel(Me, True, Nothing, New LKNoteOfInterestViewModel With {
                     .LKNoteOfInterestModel = Model}).InitialiseDataloadAsync
             Next
 
@@ -398,7 +398,7 @@ Public Class NoteOfInterestViewModelCollection
                 ' NoteOfInterest is not listed twice. When clearing, no check is made because
                 ' the list was just emptied.
                 If ClearList = False AndAlso VmList.Any(Function(x) x.NoteOfInterest = Model.NoteOfInterest) Then Continue For
-                Await New NoteOfInterestViewModel(Me, True, , New LKNoteOfInterestViewModel With {
+                Await New NoteOfInterestViewModel(Me, True, Nothing, New LKNoteOfInterestViewModel With {
                     .LKNoteOfInterestModel = Model}).InitialiseDataloadAsync
             Next
 

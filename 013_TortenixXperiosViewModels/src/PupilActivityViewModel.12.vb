@@ -116,7 +116,7 @@ Partial Public MustInherit Class PupilActivityViewModel
         'is the Debtor.Lookup Null
         If DebtorViewModel Is Nothing AndAlso Debtor.GetValueOrDefault(Guid.Empty) <> Guid.Empty Then
             'Contact is not an Debtor
-            DebtorViewModel = New DebtorViewModel(asEmpty:=True, rootViewModel:=RootViewModel, parentViewModel:=Me) With {.ID = Debtor.Value}
+            DebtorViewModel = New DebtorViewModel(IncludeContact:=False, rootViewModel:=RootViewModel, parentViewModel:=Me) With {.ID = Debtor.Value}
 
             ' Reached only when no view model came from the parent and Debtor holds a non-empty
             ' ID.
@@ -141,7 +141,7 @@ Partial Public MustInherit Class PupilActivityViewModel
         ' The field is set before the await, so a second call during the load skips the fetch;
         ' after a failed lookup the field stays set and later calls do not retry.
         If m_BookerViewModel Is Nothing AndAlso Booker.GetValueOrDefault(Guid.Empty) <> Guid.Empty Then
-            m_BookerViewModel = New BookerViewModel(asEmpty:=True, rootViewModel:=RootViewModel, parentViewModel:=Me) With {.ID = Booker.Value}
+            m_BookerViewModel = New BookerViewModel(IncludeContact:=False, rootViewModel:=RootViewModel, parentViewModel:=Me) With {.ID = Booker.Value}
 
             ServerReply = Await BookerViewModel.GetLookupItemAsync()
 
@@ -169,7 +169,7 @@ Partial Public MustInherit Class PupilActivityViewModel
         'is the Pupil.Lookup Null
         If PupilViewModel Is Nothing AndAlso PupilID.GetValueOrDefault(Guid.Empty) <> Guid.Empty Then
             'Contact is not an Pupil
-            PupilViewModel = New PupilViewModel(asEmpty:=True, rootViewModel:=RootViewModel, parentViewModel:=Me) With {.ID = PupilID.Value, .ShowContactInfomation = True}
+            PupilViewModel = New PupilViewModel(IncludeContact:=False, rootViewModel:=RootViewModel, parentViewModel:=Me) With {.ID = PupilID.Value, .ShowContactInfomation = True}
 
             ' PupilViewModel is assigned before this await, so a repeat call during the load does
             ' not start a second fetch.

@@ -78,7 +78,7 @@ Partial Public Class PupilActivityViewModelCollection
     ''' because VB compares it as an empty string.
     ''' </summary>
     Public Async Function HireLookupByStatusAsync(
-                    ByVal Status As String) As Task(Of ServerReplyContext) Implements IPupilActivityViewModelCollection.HireLookupByStatusAsync
+                    ByVal Status As String) As Task(Of ServerReplyContext)
 
 
         Dim picdb As New HireProxy

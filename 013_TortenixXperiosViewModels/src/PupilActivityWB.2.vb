@@ -40,8 +40,8 @@ Partial Public Class PupilActivityWB
             Dim CurrentTerm As AcademicYearTermViewModel = Nothing
 
             If ActivityPlanViewModel.LinkedToTerms = True Then
-                ' The nth session count applies to the term whose AcademicTermNo is n.
-                CurrentTerm = AcademicYearViewModel.AcademicYearTermViewModelCollection.VmFilteredList.Where(Function(x) x.AcademicTermNo = TermNo).FirstOrDefault
+                ' The nth session count applies to the term whose TermNo is n.
+                CurrentTerm = AcademicYearViewModel.AcademicYearTermViewModelCollection.VmFilteredList.Where(Function(x) x.TermNo = TermNo).FirstOrDefault
                 DiaryDate = CurrentTerm.DefaultFirstSession.Date
             Else
                 DiaryDate = AcademicYearViewModel.DefaultFirstSession.Date

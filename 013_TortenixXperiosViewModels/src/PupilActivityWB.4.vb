@@ -27,9 +27,9 @@ Partial Public Class PupilActivityWB
         Dim InvoicesToSave As List(Of IImportLinkedList)
         Dim ContactCategory As Integer
 
-        ' The school is resolved first because SchoolID becomes the venue when the row names
-        ' no centre.
-        If Not Await CrossRefSchoolAsync(Parent, ErrorAction) Then
+        ' The defaults shared by every import come first; the school was resolved in ValidateAsync,
+        ' since SchoolID becomes the venue when the row names no centre.
+        If Not Await MyBase.CrossRefAsync(Parent, ErrorAction) Then
             Return False
         End If
 
@@ -97,8 +97,8 @@ Partial Public Class PupilActivityWB
             End If
         End If
 
-        ' An empty filter returns every service type. The first one in the Activity category
-        ' that allows centres is kept, and the result is cached on Parent like the genders.
+        ' An empty filter returns every service type. The first one with category 1 is the centre
+        ' service type (category 3 below is the school's), cached on Parent like the genders.
         If Parent.CentreDirectServiceType = Guid.Empty Then
             Dim ServiceTypeDP = New ServiceTypeProxy
             Dim ServiceTypesRR = Await ServiceTypeDP.ServiceTypeLookupAsync("")
@@ -106,7 +106,7 @@ Partial Public Class PupilActivityWB
                 ErrorAction("Cross Ref failed " + ServiceTypesRR.ErrorContext.Message)
                 Return False
             Else
-                Dim ServiceTypeMod = ServiceTypesRR.ModelList.Where(Function(s) s.ContactCategory = ContactCategories.Activity AndAlso s.AllowForCentre).FirstOrDefault
+                Dim ServiceTypeMod = ServiceTypesRR.ModelList.Where(Function(s) s.ServiceTypeCategory = 1).FirstOrDefault
                 If ServiceTypeMod IsNot Nothing Then
                     Parent.CentreDirectServiceType = ServiceTypeMod.ServiceType
                 Else
@@ -126,7 +126,7 @@ Partial Public Class PupilActivityWB
                     ErrorAction("Cross Ref failed " + ServiceTypesRR.ErrorContext.Message)
                     Return False
                 Else
-                    Dim ServiceTypeMod = ServiceTypesRR.ModelList.Where(Function(s) s.ContactCategory = ContactCategories.Activity AndAlso s.AllowForSchool).FirstOrDefault
+                    Dim ServiceTypeMod = ServiceTypesRR.ModelList.Where(Function(s) s.ServiceTypeCategory = 3).FirstOrDefault
                     If ServiceTypeMod IsNot Nothing Then
                         Parent.SchoolDirectServiceType = ServiceTypeMod.ServiceType
                     Else
@@ -226,7 +226,7 @@ Partial Public Class PupilActivityWB
                 VenueName = CentreName
                 ' Queued centres are checked before the database, so a centre created by an
                 ' earlier row in this import is reused.
-                Dim ThisCentre = CentresToSave?.Where(Function(c) CType(c, ImportCentre).ContactName = CentreName).FirstOrDefault
+                Dim ThisCentre = CentresToSave?.Where(Function(c) CType(c, ImportCentre).CentreName = CentreName).FirstOrDefault
                 If ThisCentre IsNot Nothing Then
                     CentreID = CType(ThisCentre, ImportCentre).CentreID
                 Else
@@ -289,11 +289,11 @@ Partial Public Class PupilActivityWB
             ' ContactCategory feed the plan match and any new plan below.
             If CentreID <> Guid.Empty Then
                 VenueID = CentreID
-                ContactCategory = ContactCategories.CentreActivity
+                ContactCategory = ContactCategoryEnum.Centre
                 ServiceType = Parent.CentreDirectServiceType
             Else
                 VenueID = SchoolID
-                ContactCategory = ContactCategories.SchoolActivity
+                ContactCategory = ContactCategoryEnum.School
                 ServiceType = Parent.SchoolDirectServiceType
             End If
             'cross ref ActivityPlan
@@ -647,7 +647,7 @@ Partial Public Class PupilActivityWB
                             .InvoiceHeading = "Annual Fees",
                             .AcademicYear = Parent.AcademicYearViewModel.AcademicYear,
                             .Debtor = ParentID,
-                            .InvoiceType = InvoiceTypes.FeeNote,
+                            .InvoiceType = DLInvoiceModel.InvoiceTypeEnum.YearlyInvoice,
                             .Status = "N",
                             .TransDate = CoreFunctions.AcademicYearStarts(Parent.AcademicYearViewModel.AcademicYearNo, XperiosViewModel.CurrentConfiguration.StartAcademicYearMonth)
                         }

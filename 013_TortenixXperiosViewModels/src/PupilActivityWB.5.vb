@@ -390,7 +390,7 @@ Partial Public Class PupilActivityWB
                     ' Diaries are picked out per plan year by the ActivityPlanYear key set on
                     ' each new year, so every year gets its own UpdateListAsync call and a
                     ' failure in any of them stops the import.
-                    For Each Diary In Parent.ActivityPlanViewModelCollection.DiaryViewModelCollection.VmList.Where(Function(x) x.BaseModel.ActivityPlanYear = Ac.BaseModel.ActivityPlanYear)
+                    For Each Diary In Parent.ActivityPlanViewModelCollection.DiaryViewModelCollection.VmList.Where(Function(x) x.ItemModel.ActivityPlanYear = Ac.ItemModel.ActivityPlanYear)
                         DiaryCollection.VmList.Add(Diary)
                     Next
                     Dim UpdateReply As ServerReplyContext = Await DiaryCollection.UpdateListAsync(ObjectStateActionEnum.All)

@@ -69,8 +69,8 @@ Public Partial Class PupilActivityWB
 
 
             'create diary records:
-            Dim actPlan = Parent.ActivityPlanViewModelCollection.VmList.Where(Function(x) x.VenueID = Me.VenueID AndAlso x.Activity = Me.ActivityID AndAlso x.ActivityPlan = Me.ActivityPlan AndAlso x.Disabled = False).FirstOrDefault
-            ' If no enabled plan matches venue, activity and plan, a new plan view model is loaded
+            Dim actPlan = Parent.ActivityPlanViewModelCollection.VmList.Where(Function(x) x.VenueID = Me.VenueID AndAlso x.Activity = Me.ActivityID AndAlso x.ActivityPlan = Me.ActivityPlan).FirstOrDefault
+            ' If no plan matches venue, activity and plan, a new plan view model is loaded
             ' instead.
             If actPlan Is Nothing Then
                 actPlan = New ActivityPlanViewModel(Parent.ActivityPlanViewModelCollection, True, Nothing, Nothing, False)
@@ -90,15 +90,15 @@ Public Partial Class PupilActivityWB
                     ErrorAction(XperiosLanguage.GetLanguageString("CommitFailedReadingDiary_Label", "Commit failed reading diary") & " " & diaryDataReply.ErrorContext.Message)
                     Return False
                 End If
-                ' Only lesson and school entries are copied, taken in start-time order.
-                For Each diaryMod In diaryDataReply.ModelList.Where(Function(x) x.ContactCategory = CoreFunctions.RCContactCategoryValue.Lesson OrElse x.ContactCategory = CoreFunctions.RCContactCategoryValue.School).OrderBy(Function(x) x.StartDateTime)
+                ' Only the plan's centre and school sessions are copied (not its teacher entries), taken in start-time order.
+                For Each diaryMod In diaryDataReply.ModelList.Where(Function(x) x.ContactCategory = ContactCategoryEnum.Centre OrElse x.ContactCategory = ContactCategoryEnum.School).OrderBy(Function(x) x.StartDateTime)
 
                     ' The comparison is strict, so a lesson on the start date itself is not
                     ' copied.
                     If diaryMod.StartDateTime.Value.Date > Me.FromDate Then
                         ' Start time, session and term come from the plan's entry, but the
                         ' duration comes from the imported row.
-                        Dim mod0 As New DiaryModel With {.DiaryID = Guid.NewGuid, .Owner = tuition.TuitionApplicant, .Subject = actPlan.ActivityPlanDsc, .Location = Me.VenueName, .SubLocation = diaryMod.SubLocation, .Description = actPlan.ActivityPlanDsc & " at " & actPlan.VenueID_ContactName, .ActivityPlanYear = actPlanYear.ActivityPlanYear, .SessionNo = diaryMod.SessionNo, .DiaryEntryType = "S", .ContactCategory = CoreFunctions.RCContactCategoryValue.PupilLesson, .Duration = Me.Duration, .StartDateTime = diaryMod.StartDateTime, .TaskResult = Nothing, .AllDayEvent = False, .Reminder = False, .ReminderMinutesBeforeStart = 0, .RegisterKey = Nothing, .AcademicYear = actPlanYear.AcademicYear, .AcademicYearTerm = diaryMod.AcademicYearTerm}
+                        Dim mod0 As New DiaryModel With {.DiaryID = Guid.NewGuid, .Owner = tuition.TuitionApplicant, .Subject = actPlan.ActivityPlanDsc, .Location = Me.VenueName, .SubLocation = diaryMod.SubLocation, .Description = actPlan.ActivityPlanDsc & " at " & actPlan.VenueID_ContactName, .ActivityPlanYear = actPlanYear.ActivityPlanYear, .SessionNo = diaryMod.SessionNo, .DiaryEntryType = "S", .ContactCategory = ContactCategoryEnum.Pupil, .Duration = Me.Duration, .StartDateTime = diaryMod.StartDateTime, .TaskResult = Nothing, .AllDayEvent = False, .Reminder = False, .ReminderMinutesBeforeStart = 0, .RegisterKey = Nothing, .AcademicYear = actPlanYear.AcademicYear, .AcademicYearTerm = diaryMod.AcademicYearTerm}
                         diaryMods.Add(mod0)
                     End If
                 Next

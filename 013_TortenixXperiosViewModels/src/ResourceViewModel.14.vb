@@ -20,9 +20,9 @@ Partial Public Class ResourceViewModel
                 Dim dvm As New DisplayPanelViewModel() With {
                     .View = ctl, .ViewModel = vmmod
                 }
-                ' The dialog reports back through this record's CloseAction and SaveAction.
-                vmmod.CloseAction = AddressOf CloseAction
-                vmmod.SaveAction = AddressOf SaveAction
+                ' The dialog reports back through this record's OnCloseDialog and OnSaveDialog.
+                vmmod.CloseAction = AddressOf OnCloseDialog
+                vmmod.SaveAction = AddressOf OnSaveDialog
 
                 DisplayContainerViewModel.FlyinPanel = dvm
                 DisplayContainerViewModel.FlyinPanelShow = True
@@ -66,8 +66,8 @@ Partial Public Class ResourceViewModel
                 Dim dvm As New DisplayPanelViewModel() With {
                     .View = ctl, .ViewModel = lvmod
                 }
-                lvmod.CloseAction = AddressOf CloseAction
-                lvmod.SaveAction = AddressOf SaveAction
+                lvmod.CloseAction = AddressOf OnCloseDialog
+                lvmod.SaveAction = AddressOf OnSaveDialog
 
                 DisplayContainerViewModel.FlyinPanel = dvm
                 DisplayContainerViewModel.FlyinPanelShow = True
@@ -88,14 +88,14 @@ Partial Public Class ResourceViewModel
                         Dim scr = Await myrvm.GetItemAsync(0)
                     End If
                     Dim lvmod As New ResourceManagerViewModel(Me, "Return Resource from Repair", ResourceManagerViewModel.ActionModeEnum.ResourceFromRepair) With {
-                    .Notes = myrvm.Notes
+                    .Notes = myrvm.Notes, .ResourceRepairViewModel = myrvm
                 }
                     Dim ctl = DirectCast(Bootstrapper.Resolve(GetType(IViewLoader)), IViewLoader).GetDialogView("ucResourceFromRepair", lvmod)
                     Dim dvm As New DisplayPanelViewModel() With {
                         .View = ctl, .ViewModel = lvmod
                     }
-                    lvmod.CloseAction = AddressOf CloseAction
-                    lvmod.SaveAction = AddressOf SaveAction
+                    lvmod.CloseAction = AddressOf OnCloseDialog
+                    lvmod.SaveAction = AddressOf OnSaveDialog
 
                     DisplayContainerViewModel.FlyinPanel = dvm
                     DisplayContainerViewModel.FlyinPanelShow = True
@@ -126,8 +126,8 @@ Partial Public Class ResourceViewModel
                 Dim dvm As New DisplayPanelViewModel() With {
                     .View = ctl, .ViewModel = lvmod
                 }
-                lvmod.CloseAction = AddressOf CloseAction
-                lvmod.SaveAction = AddressOf SaveAction
+                lvmod.CloseAction = AddressOf OnCloseDialog
+                lvmod.SaveAction = AddressOf OnSaveDialog
 
                 DisplayContainerViewModel.FlyinPanel = dvm
                 DisplayContainerViewModel.FlyinPanelShow = True
@@ -141,8 +141,8 @@ Partial Public Class ResourceViewModel
                 Dim dvm As New DisplayPanelViewModel() With {
                     .View = ctl, .ViewModel = lvmod
                 }
-                lvmod.CloseAction = AddressOf CloseAction
-                lvmod.SaveAction = AddressOf SaveAction
+                lvmod.CloseAction = AddressOf OnCloseDialog
+                lvmod.SaveAction = AddressOf OnSaveDialog
 
                 DisplayContainerViewModel.FlyinPanel = dvm
                 DisplayContainerViewModel.FlyinPanelShow = True
@@ -181,6 +181,54 @@ Partial Public Class ResourceViewModel
 
         End Select
 
+    End Function
+
+    ''' <summary>
+    ''' Cancel of a ResourceManagerViewModel dialog: the fly-in closes and the resource is unchanged.
+    ''' </summary>
+    Private Sub OnCloseDialog()
+        DisplayContainerViewModel.FlyinPanelShow = False
+    End Sub
+
+    ''' <summary>
+    ''' Save of the ResourceManagerViewModel shown in the fly-in, by its mode. Status 2 is disposed,
+    ''' 1 at repair and 0 in stock (the statuses ShowToolBarTool offers the commands for).
+    ''' </summary>
+    Private Sub OnSaveDialog()
+        Dim Manager = TryCast(DisplayContainerViewModel.FlyinPanel?.ViewModel, ResourceManagerViewModel)
+        If Manager Is Nothing Then Return
+        Select Case Manager.ActionMode
+            Case ResourceManagerViewModel.ActionModeEnum.ResourceDispose
+                DisposedOfDate = Manager.DisposedOfDate
+                DisposedOfReason = Manager.DisposedOfReason
+                ResourceStatus = 2
+            Case ResourceManagerViewModel.ActionModeEnum.ResourceToRepair
+                ResourceRepairViewModelCollection.VmList.Add(Manager.ResourceRepairViewModel)
+                ResourceStatus = 1
+            Case ResourceManagerViewModel.ActionModeEnum.ResourceFromRepair
+                Manager.ResourceRepairViewModel.ReturnedFromRepair = Manager.ReturnedFromRepair
+                Manager.ResourceRepairViewModel.CostOfRepair = Manager.CostOfRepair
+                Manager.ResourceRepairViewModel.Notes = Manager.Notes
+                ResourceStatus = 0
+            Case ResourceManagerViewModel.ActionModeEnum.ResourceSetTeacherLocation
+                TeacherID = Manager.LKContactViewModelCollection.CurrentLKModel?.ID
+                SetResourceLocationType()
+            Case ResourceManagerViewModel.ActionModeEnum.ResourceSetSchoolLocation
+                SchoolID = Manager.LKContactViewModelCollection.CurrentLKModel?.ID
+                SetResourceLocationType()
+        End Select
+        LKResourceViewModel.LKResourceModel.ResourceStatus = CInt(ResourceStatus)
+        RaisePropertyChanged("IconColour")
+        RefreshVisibilities()
+        DisplayContainerViewModel.FlyinPanelShow = False
+    End Sub
+
+    ''' <summary>
+    ''' A command that no case or tab of this card took goes on to the record card base, whose
+    ''' reply tells the toolbar whether it was processed.
+    ''' </summary>
+    Private Async Function CreateObjectDialogAsync(Param As Object) As Task(Of CommandReplyContext)
+        Return Await MyBase.ProcessCommandAsync(CStr(Param))
     End Function
 
 End Class

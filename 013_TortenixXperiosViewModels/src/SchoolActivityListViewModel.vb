@@ -13,15 +13,14 @@ Partial Public Class PupilActivityViewModelCollection
   ''' Loads a lookup for each hire assigned to the given resource in the filtered assignments. It
   ''' stops at the first failed lookup, and hires loaded before that stay in the list.
   ''' </summary>
-  Async Function LoadHiresLookupByResourceAsync(ResourceID As Guid) As Task(Of ServerReplyContext) _
-    Implements IActivityClientViewModel.LoadHiresLookupByResourceAsync
+  Async Function LoadHiresLookupByResourceAsync(ResourceID As Guid) As Task(Of ServerReplyContext)
     Using lDPXClient = New HireProxy
-      For Each lResourceAssignmentViewModel In ResourceAssignmentViewModelCollection.VmFilteredList.Where(Function(p) p.ResourceModelEquals(ResourceID))
+      For Each lResourceAssignmentViewModel In ResourceAssignmentViewModelCollection.VmFilteredList.Where(Function(p) p.ResourceID = ResourceID)
         ' Several assignments can share a hire, so hires already in the list are skipped.
-        If Me.VmList.Any(Function(p) p.LKViewModel.PKEquals(lResourceAssignmentViewModel.HireID)) = False Then
+        If Me.VmList.Any(Function(p) p.LKViewModel.ID = lResourceAssignmentViewModel.HireID) = False Then
           Dim lLKHireServerModelReplyContext = Await lDPXClient.HireLookupItemAsync(lResourceAssignmentViewModel.HireID.Value)
           If lLKHireServerModelReplyContext.Success Then
-            Dim lHireViewModel = New HireViewModel(Me, True,, New LKHireViewModel With {.LKHireModel = lLKHireServerModelReplyContext.Model})
+            Dim lHireViewModel = New HireViewModel(Me, True, Nothing, New LKHireViewModel With {.LKHireModel = lLKHireServerModelReplyContext.Model})
           Else
             Return lLKHireServerModelReplyContext
           End If
@@ -32,77 +31,6 @@ Partial Public Class PupilActivityViewModelCollection
     Return New ServerReplyContext
   End Function
 
-  ''' <summary>
-  ''' Hires for the debtor are marked as awaiting provide, and their assignments are loaded one by
-  ''' one.
-  ''' </summary>
-  Async Function LoadHiresLookupByDebtorAsync(Debtor As Guid) As Task(Of ServerReplyContext) _
-  Implements IActivityClientViewModel.LoadHiresLookupByDebtorAsync
-
-    Using lDPXClient = New HireProxy
-      Dim lLKHireServerModelListReplyContext = Await lDPXClient.HireLookupByDebtorAsync(Debtor)
-      If lLKHireServerModelListReplyContext.Success Then
-        For Each lLKHireModel In lLKHireServerModelListReplyContext.ModelList
-          ' Skips hires already listed, so calling this again adds no duplicates.
-          If Me.VmList.Any(Function(p) p.LKViewModel.PKEquals(lLKHireModel.HireID)) = False Then
-            Dim lHireViewModel = New HireViewModel(Me, True,,,) With {.LKViewModel = New LKHireViewModel With {.LKHireModel = lLKHireModel}, .IsAwaitingProvide = True}
-            Dim lServerReplyContext = Await Me.LoadAssignmentsAsync(lHireViewModel.HireID)
-          End If
-        Next
-      End If
-      ' Reflects only the debtor lookup, because the assignment results above are not checked.
-      Return lLKHireServerModelListReplyContext
-    End Using
-  End Function
-
-  Private Async Function PrepareSchoolResourceAddHireAsync() As Task(Of ServerReplyContext)
-    Dim lServerReplyContext As ServerReplyContext
-
-    lServerReplyContext = Await PrepareResourceAddHireAsync()
-    If lServerReplyContext.Success = False Then
-      Return lServerReplyContext
-    End If
-
-  End Function
-
-  Private Async Function PreparePupilResourceAddHireAsync() As Task(Of ServerReplyContext)
-    Dim lServerReplyContext As ServerReplyContext
-    Await PrepareResourceAddHireAsync()
-    Return lServerReplyContext
-
-  End Function
-
-  Private Async Function PrepareTuitionLinkedResourceAddHireAsync(TuitionApplicantViewModel As TuitionApplicantViewModel) As Task(Of ServerReplyContext)
-    Dim lServerReplyContext As ServerReplyContext
-
-    lServerReplyContext = Await PrepareResourceAddHireAsync()
-    If lServerReplyContext.Success = False Then
-      Return lServerReplyContext
-    End If
-
-  End Function
-
-  ''' <summary>
-  ''' A failed lookup returns without a message, but a failed item load shows an error and returns
-  ''' that reply.
-  ''' </summary>
-  Public Async Function LoadHiresLookupByIDAsync(Hire As Guid) As Task(Of ServerReplyContext) _
-  Implements IActivityClientViewModel.LoadHiresLookupByIDAsync
-    Dim lHireProxy = New HireProxy
-    Dim lServerReplyContext = Await lHireProxy.HireLookupItemAsync(Hire)
-    If lServerReplyContext.Success Then
-      Dim lHireViewModel = New HireViewModel(Me, True,, New LKHireViewModel With {.LKHireModel = lServerReplyContext.Model})
-      Dim lHireViewModelEnsureItemLoadedServerReplyContext = Await lHireViewModel.EnsureItemLoadedAsync
-      If lHireViewModelEnsureItemLoadedServerReplyContext.Success = False Then
-        BaseViewModel.DisplayErrorMessage("Error Loading Member", lHireViewModelEnsureItemLoadedServerReplyContext.ErrorContext.ToString, True)
-        Return lHireViewModelEnsureItemLoadedServerReplyContext
-      End If
-      Return lServerReplyContext
-    Else
-      Return lServerReplyContext
-    End If
-  End Function
-
   Async Function HireLookupRequiredAssignmentAsync(ServiceTypeCategory As ServiceTypeModel.ServiceTypeCategoryEnum) As Task(Of ServerReplyContext)
     Dim lClientProxy = New HireProxy
     Dim lLKHireServerModelListReplyContext As ServerLKModelListReplyContext(Of LKHireModel) = Await lClientProxy.HireLookupRequiredAssignmentAsync(ServiceTypeCategory)
@@ -110,7 +38,7 @@ Partial Public Class PupilActivityViewModelCollection
     Me.VmList = New NotifyingList(Of IPupilActivityViewModel)
     If lLKHireServerModelListReplyContext.Success Then
       For Each lLKHireModel In lLKHireServerModelListReplyContext.ModelList
-        Dim lHireViewModel = New HireViewModel(Me, True,,) With {.LKViewModel = New LKHireViewModel With {.LKHireModel = lLKHireModel}}
+        Dim lHireViewModel = New HireViewModel(Me, True, Nothing) With {.LKViewModel = New LKHireViewModel With {.LKHireModel = lLKHireModel}}
       Next
     End If
     ' This runs on failure too, so progress is hidden and the grid shown either way.

@@ -84,6 +84,22 @@ Partial Public Class StudyViewModel
 
     End Function
 
+    ''' <summary>
+    ''' The reverse of UpdateDelegatesWithNewItemCostAsync: each study item takes its Cost from the
+    ''' first study member item of the same StudyItem. A study item no member holds keeps its cost.
+    ''' </summary>
+    Public Async Function RefreshItemCostsFromStudyMembersAsync() As Task(Of ServerReplyContext)
+        For Each cStudyMemberViewModel As StudyMemberViewModel In StudyMemberViewModelCollection.VmList
+            Dim Reply = Await cStudyMemberViewModel.GetStudyMemberItemViewModelsAsync()
+            If Not Reply.Success Then Return Reply
+        Next
+        For Each cStudyItemViewModel As StudyItemViewModel In StudyItemViewModelCollection.VmList
+            Dim cStudyMemberItemViewModel As StudyMemberItemViewModel = StudyMemberViewModelCollection.VmList.Cast(Of StudyMemberViewModel).SelectMany(Function(x) x.StudyMemberItemViewModelCollection.VmList).Where(Function(x As StudyMemberItemViewModel) x.StudyItem = cStudyItemViewModel.StudyItem).FirstOrDefault
+            If cStudyMemberItemViewModel IsNot Nothing AndAlso cStudyItemViewModel.Cost <> cStudyMemberItemViewModel.Cost Then cStudyItemViewModel.Cost = cStudyMemberItemViewModel.Cost
+        Next
+        Return New ServerReplyContext
+    End Function
+
 #End Region
 
 End Class

@@ -183,7 +183,7 @@ Public Class TeacherQualificationViewModelCollection
             VmList.Clear()
 
             ' Load into a new TeacherQualificationDetailViewModel
-            Call Await New TeacherQualificationViewModel(Me, True,
+            Await New TeacherQualificationViewModel(Me, True,
                                                  res.Model).InitialiseDataloadAsync
 
             ' Not a dependancy?
@@ -231,7 +231,7 @@ Public Class TeacherQualificationViewModelCollection
                                                                                                       Offset, Take)
 
             ' Load into Immutable ViewModels
-            Call Await LoadListAsync(ServerReply, Offset = 0)
+            Await LoadListAsync(ServerReply, Offset = 0)
 
             ' Return the serverReply
             Return ServerReply.ToServerReplyContext()
@@ -258,7 +258,7 @@ Public Class TeacherQualificationViewModelCollection
             Await New TeacherQualificationProxy(UseMaster).GetTeacherQualificationModelListByTeacherIDAsync(TeacherID)
 
         ' Load the list and check if any actual items were loaded...
-        Call Await LoadListAsync(ServerReply, ClearList)
+        Await LoadListAsync(ServerReply, ClearList)
 
         ' Not a dependancy?
         If Not IsDependancyViewModel Then
@@ -296,7 +296,7 @@ Public Class TeacherQualificationViewModelCollection
             For Each itm In ServerReply.ModelList
 
                 ' Create new items and load into the VmList and VmFilteredList collections
-                Call Await New TeacherQualificationViewModel(Me, True,
+                Await New TeacherQualificationViewModel(Me, True,
                                                      itm).InitialiseDataloadAsync()
 
             Next
@@ -342,10 +342,10 @@ Public Class TeacherQualificationViewModelCollection
             End If
 
             ' Ensure the ViewModel is loaded
-            Call Await vm.InitialiseDataloadAsync()
+            Await vm.InitialiseDataloadAsync()
 
             ' Load children
-            Call Await vm.GetLinkedTablesAsync()
+            Await vm.GetLinkedTablesAsync()
 
         Next
 

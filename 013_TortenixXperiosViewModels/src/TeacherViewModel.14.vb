@@ -190,6 +190,14 @@ Partial Public Class TeacherViewModel
         End Set
     End Property
 
+    ''' <summary>
+    ''' Reloads the selected contract on the dashboard for the academic year now chosen in the
+    ''' activity plan collection.
+    ''' </summary>
+    Private Async Function RebuildDashboard() As Task
+        Await Me.TeacherContractViewModelCollection.CurrentListViewModel.LoadTeachingContract(Me.ActivityPlanViewModelCollection.LKAcademicYearViewModel)
+    End Function
+
 #End Region 'Methods
 
 #End Region 'Tab Control

@@ -16,8 +16,6 @@ Partial Public Class TeacherViewModel
 
         Dim replyContext = Await Me.LoadTeacherQualificationsAsync()
 
-        replyContext = Await Me.LoadTeacherCoursesAsync()
-
         Return replyContext
 
     End Function
@@ -60,9 +58,7 @@ Partial Public Class TeacherViewModel
 
         Next
 
-        ' Courses are saved before the root update, and their reply becomes the result when
-        ' all deletes succeeded.
-        Return Await Me.SaveTeacherCoursesAsync()
+        Return New ServerReplyContext()
 
     End Function
 
@@ -102,9 +98,7 @@ Partial Public Class TeacherViewModel
             If Not reply.Success Then Return reply
         End If
 
-        ' Children are saved first, so any failure there returns before the final teacher save
-        ' step runs.
-        Return Await Me.AfterSaveTeacherAsync()
+        Return New ServerReplyContext()
     End Function
 
 #End Region ' Overrides

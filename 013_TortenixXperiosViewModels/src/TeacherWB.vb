@@ -242,7 +242,7 @@ Public Class TeacherWB
 	Public Overrides Async Function CrossRefAsync(Parent As DataImportViewModel, ErrorAction As Action(Of String)) As Task(Of Boolean)
 		Dim contactProxy As New ContactProxy
 
-		Dim contactReply As ServerModelListReplyContext(Of Contact_SelectMatchingIndividualModel) = Await contactProxy.SelectMatchingIndividualAsync(Title, FirstName, LastName, ContactCategoryType.Teacher, AddressLine1, "", LandLine, Mobile)
+		Dim contactReply As ServerModelListReplyContext(Of Contact_SelectMatchingIndividualModel) = Await contactProxy.SelectMatchingIndividualAsync(Title, FirstName, LastName, XperiosEnums.ContactCategoryEnum.Teacher, AddressLine1, "", LandLine, Mobile)
 		If Not contactReply.Success Then
 			ErrorAction(XperiosLanguage.GetLanguageString("CrossRefFailed_Label", "Cross Ref failed") & " " & contactReply.ErrorContext.Message)
 			Return False
@@ -258,7 +258,7 @@ Public Class TeacherWB
 			Dim ContactModel = contactModelReply.Model
 			' ContactCategory is a flag set, so the Teacher bit is masked out. A contact
 			' holding Teacher plus other categories still counts as a teacher.
-			If (ContactModel.ContactCategory And ContactCategoryType.Teacher) = ContactCategoryType.Teacher Then
+			If (ContactModel.ContactCategory And XperiosEnums.ContactCategoryEnum.Teacher) = XperiosEnums.ContactCategoryEnum.Teacher Then
 				ErrorAction(XperiosLanguage.GetLanguageString("CrossRefFailed_Label", "Cross Ref failed") & " - " & XperiosLanguage.GetLanguageString("TeacherAlreadyExists_Label", "A teacher having these details already exists with a different Pay Reference"))
 				Return False
 			End If

@@ -1387,6 +1387,19 @@ Partial Public Class TeachingContractViewModel
 
     End Function
 
+    ''' <summary>
+    ''' Adds a new year row for this contract in the academic year shown, attached to the year
+    ''' collection and made its current record.
+    ''' </summary>
+    Private Sub CreateTeachingContractYear()
+        If TeachingContractYearViewModelCollection Is Nothing Then Return
+        Dim NewModel As New TeachingContractYearModel With {.TeachingContract = Me.TeachingContract,
+                                                            .AcademicYear = If(AcademicYear_AcademicYearLK Is Nothing, Guid.Empty, AcademicYear_AcademicYearLK.ID)}
+        NewModel.MarkAsAdded()
+        Dim NewYear As New TeachingContractYearViewModel(TeachingContractYearViewModelCollection, True, NewModel)
+        TeachingContractYearViewModelCollection.RefreshCollectionList(DataEnums.SetCurrentRecordEnum.Last)
+    End Sub
+
     Public Async Function GetTeachingContractYear(AcademicYear As Guid) As Task
 
         ' The year is marked loaded before the fetch is awaited. A second call for the same

@@ -353,7 +353,7 @@ Public Class TeachingGroupViewModel
                     Await LKTeachingGroupViewModelCollection.SetCurrentLKViewModelAsync(NewLKTeachingGroup)
                 Else
                     If LKTeachingGroupViewModelCollection Is Nothing OrElse LKTeachingGroupViewModelCollection.VMLK Is Nothing Then Exit Function
-                    Dim LKTeachingGroupViewModel As LKTeachingGroupViewModel = LKTeachingGroupViewModelCollection.VMLK.Where(Function(m) m.TeachingGroup = Me.TeachingGroup).FirstOrDefault
+                    Dim LKTeachingGroupViewModel As LKTeachingGroupViewModel = LKTeachingGroupViewModelCollection.VMLK.Where(Function(m) m.ID = Me.TeachingGroup).FirstOrDefault
                     If LKTeachingGroupViewModel Is Nothing Then Exit Function
                     LKTeachingGroupViewModel.LKTeachingGroupModel = mdlLKTeachingGroup
                 End If
@@ -361,7 +361,7 @@ Public Class TeachingGroupViewModel
         ElseIf ItemModel.WasDeleted Then
             Dim LKTeachingGroupViewModel As LKTeachingGroupViewModel = Nothing
             If LKTeachingGroupViewModelCollection IsNot Nothing Then
-                LKTeachingGroupViewModel = LKTeachingGroupViewModelCollection.VMLK.Where(Function(m) m.TeachingGroup = Me.TeachingGroup).FirstOrDefault
+                LKTeachingGroupViewModel = LKTeachingGroupViewModelCollection.VMLK.Where(Function(m) m.ID = Me.TeachingGroup).FirstOrDefault
                 Dim mdlLKTeachingGroup As Models.LKTeachingGroupModel = LKTeachingGroupViewModel.LKTeachingGroupModel
                 LKTeachingGroupViewModelCollection.VMLK.Remove(LKTeachingGroupViewModel)
                 ' After the row is removed, the current item is cleared when the filtered list is

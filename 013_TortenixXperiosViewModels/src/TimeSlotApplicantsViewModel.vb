@@ -94,7 +94,7 @@ Public Class TimeSlotApplicantsViewModel
             ' The command is built once, on first access, and reused afterwards.
             If m_DropCommandCommand Is Nothing Then
                 Dim mInstanceCommandFactory As ICommandFactory = CType(Bootstrapper.Resolve(GetType(ICommandFactory)), ICommandFactory)
-                m_DropCommandCommand = mInstanceCommandFactory.CreateCommandInstance(Async Function(p As Object) Await DropCommandExecuteAsync(p), AddressOf DropCommandCanExecute)
+                m_DropCommandCommand = mInstanceCommandFactory.CreateCommandInstance(AddressOf DropCommandExecuteAsync, AddressOf DropCommandCanExecute)
             End If
             Return m_DropCommandCommand
         End Get

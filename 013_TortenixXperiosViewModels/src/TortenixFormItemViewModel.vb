@@ -1456,7 +1456,7 @@ Partial Public Class TortenixFormItemViewModel
         ' ParentCollection is used here with no check, so SequenceNo can only be changed on an
         ' item that has a parent collection. The notification lets a view bound to the ordered
         ' list re-sort.
-        Me.ParentCollection.RaisePropertyChanged(NameOf(Me.ParentCollection.VmFilteredListOrdered))
+        Me.ParentCollection.RaisePropertyChanged(NameOf(Me.ParentCollection.VmFilteredList))
       Case Else
 
     End Select
@@ -1490,7 +1490,7 @@ Partial Public Class TortenixFormItemViewModel
       Dim NewTortenixForm As TortenixFormItemViewModel = Me.ParentCollection.VmFilteredList.Where(Function(x) x.SequenceNo < Me.SequenceNo).LastOrDefault()
       If NewTortenixForm IsNot Nothing Then
         ' Both assignments go through the SequenceNo setter, so PropertyModified raises
-        ' VmFilteredListOrdered on the parent once for each item.
+        ' VmFilteredList on the parent once for each item.
         Me.SequenceNo = NewTortenixForm.SequenceNo
         NewTortenixForm.SequenceNo = MyCurRank
       Else

@@ -144,7 +144,7 @@ Public Class TranslationLanguageViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = CardinalListBaseViewPaneSettings.eDetailViewMode.sdvmByTable Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         If Me.ConfirmedDate Is Nothing Then
                             Return False
                         End If
@@ -249,7 +249,7 @@ Public Class TranslationLanguageViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = CardinalListBaseViewPaneSettings.eDetailViewMode.sdvmByTable Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         If Me.ConfirmedZendevioID Is Nothing Then
                             Return False
                         End If
@@ -331,7 +331,7 @@ Public Class TranslationLanguageViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = CardinalListBaseViewPaneSettings.eDetailViewMode.sdvmByTable Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' A null code also counts as empty here, because Nothing = "" is True in
                         ' Visual Basic.
                         If Me.LanguageCode = "" Then
@@ -414,7 +414,7 @@ Public Class TranslationLanguageViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = CardinalListBaseViewPaneSettings.eDetailViewMode.sdvmByTable Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                     End If
                     ' When visibility is unspecified, this field is always shown, whatever the
                     ' view mode.
@@ -491,7 +491,7 @@ Public Class TranslationLanguageViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = CardinalListBaseViewPaneSettings.eDetailViewMode.sdvmByTable Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                     End If
                     Return True
 
@@ -567,7 +567,7 @@ Public Class TranslationLanguageViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
-                    If Me.ViewMode = CardinalListBaseViewPaneSettings.eDetailViewMode.sdvmByTable Then
+                    If Me.ViewMode = TortenixCoreEnums.ViewModeEnum.View Then
                         ' A null description is hidden too in the by-table view, since Nothing =
                         ' "" is True.
                         If Me.TranslationLanguageDsc = "" Then
@@ -654,7 +654,7 @@ Public Class TranslationLanguageViewModel
 
         ' A reload is refused while an update is pending. The caller gets a failed reply rather
         ' than an exception, and the current model is kept.
-        If Not Await Me.UpdateRequiredAsync() Then Return New ServerReplyContext(False, "Currently in the process of updating the data in this View Model")
+        If Not Await Me.UpdateRequiredAsync() Then Return New ServerReplyContext With {.Success = False, .ResultInformation = "Currently in the process of updating the data in this View Model"}
 
         'Load all lookups for this ViewModel
         If Me.ParentCollection Is Nothing Then

@@ -2,7 +2,6 @@
 Imports Tortenix.Xperios.Models
 Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.ViewModels.ActivityPlanViewModelCollection
-Imports Tortenix.Xperios.ViewModels.IPupilActivityViewModel
 #End Region
 
 
@@ -231,6 +230,23 @@ Partial Public Class TuitionTransferViewModel : Inherits DialogViewModel
 #Region "Methods"
 
     ''' <summary>
+    ''' Recalculates the transfer enrolment's fees from its new start date; a failed calculation is shown.
+    ''' </summary>
+    Private Async Sub GetInvoiceDetails()
+        Dim CalculationReply = Await Me.TransferTuitionApplicantViewModel.CalculateValuesAsync(Me.TransferTuitionApplicantViewModel.CalculationAcademicYearTerm)
+        If Not CalculationReply.Success Then Me.DisplayErrorMessage("Calculate Tuition Fees", CalculationReply.ErrorContext.Message)
+    End Sub
+
+    ''' <summary>
+    ''' Loads the activity plans held at the venue picked in the venue lookup, for ChangeActivity to take.
+    ''' </summary>
+    Private Async Function VenueSelectedAsync(LKContactViewModel As LKContactViewModel) As Task
+        Await Me.ActivityPlanViewModelCollection.GetItemsByVenueIDAsync(LKContactViewModel.ID, ClearList:=True)
+        Me.ActivityPlanViewModelCollection.RefreshCollectionList()
+        ToolbarCoordinator.RefreshToolbarOnce()
+    End Function
+
+    ''' <summary>
     ''' Adds in the toolbar
     ''' </summary>
     Public Overrides Function DefineMenuToolBar() As List(Of ToolBarItem)
@@ -410,7 +426,7 @@ Partial Public Class TuitionTransferViewModel : Inherits DialogViewModel
         ' only pushes into this view-model once it exists.
         Me.TransferTuitionApplicantViewModel = New TuitionApplicantViewModel(Me.PupilActivityViewModelCollection, False, NewTuitionApplicantModel, NewLKTuitionApplicantViewModel, False) With
         {
-        .DisplayMode = DisplayModeEnum.Transfer,
+        .DisplayMode = IPupilActivityViewModel.DisplayModeEnum.Transfer,
         .TransferedFrom = TuitionApplicantViewModel.TuitionApplicant,
         .PerformCalculationOnChange = True,
         .StartDate = Me.TransferDate,

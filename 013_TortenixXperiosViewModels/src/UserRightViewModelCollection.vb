@@ -325,6 +325,17 @@ Public Class UserRightViewModelCollection
 
   End Function
 
+  ''' <summary>
+  ''' Adds an attached row for a new right of the parent's user; its model is marked Added, so
+  ''' UpdateListAsync saves it.
+  ''' </summary>
+  Public Async Function AddNewItemAsync() As Task(Of UserRightViewModel)
+    Dim NewModel As New UserRightModel With {.UserID = Me.ParentViewModel.GetValue(Of Guid)("UserID"), .ObjectState = Core.DataEnums.ObjectStateEnum.Added}
+    Dim NewItem As New UserRightViewModel(Me, True, NewModel, Nothing)
+    Await NewItem.InitialiseDataloadAsync
+    Return NewItem
+  End Function
+
   Public Async Sub AllocateButtonCommandExecute(ByVal Param As Object)
 
     ' Each selected group takes one row, and UpdateStages rises once per group rather than once
@@ -350,12 +361,9 @@ Public Class UserRightViewModelCollection
 
     Next
 
-    ' The parent is marked modified here only when change notification was off. When it is
-    ' already on, no modified state is set by this method.
-    If Me.ParentViewModel.ChangeNotificationEnabled = False Then
-      Me.ParentViewModel.EnableChangeNotification()
-      Me.ParentViewModel.SetModifiedState(True)
-    End If
+
+    ' The parent is marked modified, so the allocated groups are saved with it.
+    Me.ParentViewModel.Modified = True
 
     ' AvailableGroups is computed on every read, so raising this is what makes a bound list drop
     ' the groups just allocated.

@@ -25,14 +25,10 @@ Partial Public Class UsersReportViewModel
     End Property
     Public ReadOnly Property AddInfoVisible As Boolean
         Get
-            ' Only unsaved records, whose ID is still empty, can show extra info. A saved record
-            ' always returns False here.
-            If Me.ID = Guid.Empty Then
                 ' A missing menu item is treated the same as a record card.
                 If MenuItem Is Nothing OrElse MenuItem.ItemType = MenuCommandType.RecordCard Then
                     Return True
                 End If
-            End If
             Return False
         End Get
     End Property

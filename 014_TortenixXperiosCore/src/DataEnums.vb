@@ -68,6 +68,7 @@ Public Class DataEnums
         AddNew = Added
         Adding = Added
         Insert = Added
+        Inserted = Added
         DoesNotExist = Added
         ' A study member entry never saved, dropped from the list rather than marked removed.
         Template = Added
@@ -134,6 +135,12 @@ Public Class DataEnums
         ' The exam session and teacher screens' spellings: a deleted row, a row not yet saved.
         DeletedRecord = Deleted
         NewRecord = Added
+        ' The grade, group-evidence, library and group-member screens' spellings: a row marked to go
+        ' or deleted, a rated log to update, a member not yet saved.
+        MarkForDelete = Deleted
+        ObjectState_Deleted = Deleted
+        Edited = Modified
+        CreatingState = Added
     End Enum
     ''' <summary>Determines what records are updated when a major data update is undertaken</summary>
     Public Enum SyncSplitModeEnum
@@ -512,6 +519,7 @@ Public Class DataEnums
         Marketing = XperiosAccount
         ' The image manager names the program's storage account; issue attachments are the customer's own documents.
         xperiosstorage = XperiosAccount
+        XperiosData = XperiosAccount
         Document = CustomerPrivateAccount
         ' The system manager, portal parameters and remission evidence name the program's account
         ' (Production, API, Xperios, its media and portal content); public images go to the
@@ -539,6 +547,8 @@ Public Class DataEnums
         ReplaceIfExists = CreateAsPrivate
         CreateOverwriteAlways = CreateAsPrivate
         ReplaceAlways = CreateAsPrivate
+        ' A library resource saved again over its blob: the last save wins.
+        AllowModificationLastWriteWins = Overwrite
         ' A new issue attachment, saved under a fresh name in the customer's private container.
         FailIfExists = CreateAsPrivate
         ' Further spellings of a save that creates the private container where it is missing;

@@ -1553,6 +1553,12 @@ Public Class TortenixCoreEnums
         Add = ViewModeEnum.AddMode
     End Enum
 
+    ' A table column's stored ColumnFormatType code (TableColumnViewModel: 0 none, 1 enum,
+    ' 2 format string, 4 enum bitwise, 5 time, 6 media).
+    Public Enum ColumnFormat As Byte
+        Unformatted = 0
+    End Enum
+
     Public Enum CommandMode
         Create = ViewModeEnum.AddMode
         Edit = ViewModeEnum.EditMode

@@ -97,6 +97,7 @@ Public Class ContactActivityModel
         <Description("Message With Email Notification")> MessageWithEmailNotification = 11
         ' A secure message is the portal message with its email notification.
         SendSecureMessage = MessageWithEmailNotification
+        SecureMessage = MessageWithEmailNotification
         <Description("Message With Email and SMS Notification")> MessageWithEmailAndSMSNotification = 13
 
         <Description("PhoneCall")> PhoneCall = 2

@@ -975,4 +975,24 @@ Partial Public Class GroupMemberBillingViewModel
             End If
         End Set
     End Property
+    ''' <summary>
+    ''' The bursaries and remissions offered for choice: those not archived, as the other lookup
+    ''' lists' Available properties give them.
+    ''' </summary>
+    Public ReadOnly Property AvailableBursaryLK As List(Of LKBursaryViewModel)
+        Get
+            Dim _LK = GetAvailableLK(Of LKBursaryViewModel)()
+            If _LK IsNot Nothing Then Return _LK.ToList()
+            If BursaryLK IsNot Nothing Then Return BursaryLK.Where(Function(x) Not x.Archive).ToList()
+            Return New List(Of LKBursaryViewModel)
+        End Get
+    End Property
+    Public ReadOnly Property AvailableRemissionLK As List(Of LKRemissionViewModel)
+        Get
+            Dim _LK = GetAvailableLK(Of LKRemissionViewModel)()
+            If _LK IsNot Nothing Then Return _LK.ToList()
+            If RemissionLK IsNot Nothing Then Return RemissionLK.Where(Function(x) Not x.Archive).ToList()
+            Return New List(Of LKRemissionViewModel)
+        End Get
+    End Property
 End Class

@@ -814,4 +814,51 @@ Partial Public Class GroupMemberViewModel
 #End Region
 
 
+#Region "Loading"
+
+    ''' <summary>
+    ''' Loads the member's full record once, for editing, as HireViewModel.LoadHireAsync does for a
+    ''' hire; later calls return an empty reply without going to the server.
+    ''' </summary>
+    Public Async Function LoadGroupMemberAsync() As Task(Of ServerReplyContext)
+        If ItemModel IsNot Nothing Then Return New ServerReplyContext
+        Dim oServerReply As ServerReplyContext = Await GetItem(0)
+        If Not oServerReply.Success Then
+            BaseViewModel.DisplayErrorMessage("Load Group Member", oServerReply.ErrorContext, Nothing) : Return oServerReply
+        End If
+        Await ParentCollection.LoadLookups()
+        Return oServerReply
+    End Function
+
+    ''' <summary>
+    ''' Loads the member's billing rows once, as lookup rows; the collection is assigned before the
+    ''' fetch, so a later call returns early even if this fetch failed.
+    ''' </summary>
+    Public Async Function LoadLookupGroupMemberBillingAsync() As Task(Of ServerReplyContext)
+        If GroupMemberBillingViewModelCollection IsNot Nothing Then Return New ServerReplyContext
+        GroupMemberBillingViewModelCollection = New GroupMemberBillingViewModelCollection(ParentCollection.ParentRecordCardViewModel, ParentCollection.ParentContainerViewModel, Me, True)
+        Dim oServerReply As ServerReplyContext = Await GroupMemberBillingViewModelCollection.GetGroupMemberBillingLookupItems(GroupMemberID)
+        If Not oServerReply.Success Then
+            BaseViewModel.DisplayErrorMessage("Load Group Member Billing", oServerReply.ErrorContext, Nothing)
+        End If
+        Return oServerReply
+    End Function
+
+    ''' <summary>
+    ''' The contacts who may pay for the pupil chosen for a new membership (the pupil's parents and
+    ''' other linked payers, as PupilProxy.LoadPotentialPayersAsync finds them).
+    ''' </summary>
+    Public Property PotentialPayers As List(Of ContactViewModel)
+
+    Public Async Function LoadPotentialPayersAsync() As Task(Of ServerReplyContext)
+        Dim ListReply = Await New Tortenix.DataProxy.PupilProxy().LoadPotentialPayersAsync(PupilID)
+        If ListReply.Success Then
+            PotentialPayers = ListReply.ModelList.Select(Function(m) New ContactViewModel() With {.ItemModel = m}).ToList
+            RaisePropertyChanged("PotentialPayers")
+        End If
+        Return ListReply
+    End Function
+
+#End Region
+
 End Class

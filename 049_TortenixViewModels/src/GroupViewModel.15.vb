@@ -134,6 +134,22 @@ Partial Public Class GroupViewModel
     Return Rdc
   End Function
 
+  ''' <summary>
+  ''' The group's narration: V5 holds no narration data for a group (no field, table or service
+  ''' carries it), so there is nothing to save and the step succeeds.
+  ''' </summary>
+  Private Async Function UpdateNarrator() As Task(Of ServerReplyContext)
+    Return Await Task.FromResult(New ServerReplyContext)
+  End Function
+
+  ''' <summary>
+  ''' No narration command exists in V5, so every command is left for the member activity
+  ''' handler.
+  ''' </summary>
+  Private Async Function ProcessNarrationCommandAsync(Param As String) As Task(Of CommandReplyContext)
+    Return Await Task.FromResult(New CommandReplyContext(False))
+  End Function
+
 #End Region
 
 #End Region

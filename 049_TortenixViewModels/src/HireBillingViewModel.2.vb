@@ -672,7 +672,7 @@ Partial Public Class HireBillingViewModel
   ''' </list></remarks>
   Public ReadOnly Property AvailableAcademicYearLK As List(Of LKAcademicYearViewModel)
     Get
-      ' A list from GetAvailableLK takes precedence. Otherwise only entries with AllowSelection
+      ' A list from GetAvailableLK takes precedence. Otherwise only entries not archived
       ' are offered. Returns Nothing when neither source exists, so callers must check for
       ' Nothing, not just an empty list.
       Dim oAvailable = GetAvailableLK(Of LKAcademicYearViewModel)()
@@ -680,7 +680,7 @@ Partial Public Class HireBillingViewModel
         Return oAvailable.ToList
       End If
       If Not AcademicYearLK Is Nothing Then
-        Return AcademicYearLK.Where(Function(x) x.AllowSelection = True).ToList
+        Return AcademicYearLK.Where(Function(x) Not x.Archive).ToList
       End If
       Return Nothing
     End Get
@@ -737,14 +737,14 @@ Partial Public Class HireBillingViewModel
   ''' </list></remarks>
   Public ReadOnly Property AvailableBursaryLK As List(Of LKBursaryViewModel)
     Get
-      ' Same precedence as the academic year list: GetAvailableLK first, then BursaryLK filtered
-      ' by AllowSelection, else Nothing.
+      ' Same precedence as the academic year list: GetAvailableLK first, then BursaryLK filtered to
+      ' not archived, else Nothing.
       Dim oAvailable = GetAvailableLK(Of LKBursaryViewModel)()
       If Not oAvailable Is Nothing Then
         Return oAvailable.ToList
       End If
       If Not BursaryLK Is Nothing Then
-        Return BursaryLK.Where(Function(x) x.AllowSelection = True).ToList
+        Return BursaryLK.Where(Function(x) Not x.Archive).ToList
       End If
       Return Nothing
     End Get
@@ -808,7 +808,7 @@ Partial Public Class HireBillingViewModel
         Return oAvailable.ToList
       End If
       If Not RemissionLK Is Nothing Then
-        Return RemissionLK.Where(Function(x) x.AllowSelection = True).ToList
+        Return RemissionLK.Where(Function(x) Not x.Archive).ToList
       End If
       Return Nothing
     End Get
@@ -828,7 +828,8 @@ Partial Public Class HireBillingViewModel
           ' another fetch.
           Task.Run(
               Async Function()
-                m_HireID_HireLK = Await BusinessRelationshipProxy.GetHireBillingHireID(HireID)
+                Dim Reply = Await New Tortenix.DataProxy.HireProxy().HireLookupItemAsync(HireID, False)
+                If Reply.Success Then m_HireID_HireLK = New LKHireViewModel With {.LKHireModel = Reply.Model}
                 RaisePropertyChanged("HireID_DisplayName")
               End Function
                    )

@@ -48,7 +48,7 @@ Partial Public Class HireBillingViewModel
          Me.BursaryLK = New List(Of LKBursaryViewModel)
       End If 'If BursaryLRC.Success Then
       RaisePropertyChanged(NameOf(AvailableBursaryLK))
-      RaisePropertyChanged(NameOf(Bursary_DisplayName))
+      RaisePropertyChanged("Bursary_DisplayName")
       RaisePropertyChanged(NameOf(Bursary1_DisplayName))
       RaisePropertyChanged(NameOf(Bursary2_DisplayName))
 

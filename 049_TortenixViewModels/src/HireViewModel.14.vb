@@ -65,6 +65,16 @@ Partial Public Class HireViewModel
     End Enum
 
 
+    ''' <summary>
+    ''' The hire's detail tabs: the summary, the full hire record and its billing (the order the
+    ''' other activity rows' detail tabs take).
+    ''' </summary>
+    Private Enum vmDetailTabs
+        Summary = 0
+        Information = 1
+        Billing = 2
+    End Enum
+
     Public Overrides Async Sub TabIndexChanged(NewTabIndex As Integer)
         Select Case NewTabIndex
             Case vmDetailTabs.Information

@@ -85,11 +85,11 @@ Partial Public Class HireViewModel
                 Return "(AdditionalInformationXML Value)"
             Else
                 If ItemModel IsNot Nothing Then
-                    ' Loads the XML on first access, but only for a model that is not
-                    ' Detached; a detached model returns whatever it already holds. The
+                    ' Loads the XML on first access, but only for a model that is stored (not
+                    ' Added); a new model returns whatever it already holds. The
                     ' _Reading check stops a getter call made while a read is in progress from
                     ' starting a second read.
-                    If ItemModel.ObjectState <> ObjectStateEnum.Detached AndAlso Not ItemModel.AdditionalInformationXML_Read AndAlso Not ItemModel.AdditionalInformationXML_Reading Then
+                    If ItemModel.ObjectState <> ObjectStateEnum.Added AndAlso Not ItemModel.AdditionalInformationXML_Read AndAlso Not ItemModel.AdditionalInformationXML_Reading Then
                         ReadAdditionalInformationXML()
                     End If
                     Return ItemModel.AdditionalInformationXML

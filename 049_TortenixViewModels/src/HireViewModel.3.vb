@@ -157,7 +157,7 @@ Partial Public Class HireViewModel
       If retLK IsNot Nothing Then Return retLK.ToList
 
       Dim lklist = ServiceTypeLK
-      If lklist IsNot Nothing Then Return lklist.Where(Function(vm) vm.Type = TortenixCoreEnums.ServiceTypeTypeEnum.Hire).ToList
+      If lklist IsNot Nothing Then Return lklist.Where(Function(vm) vm.ServiceTypeCategory = ServiceTypeCategoryEnum.ResourceHire).ToList
 
       Return Nothing
     End Get
@@ -183,7 +183,7 @@ Partial Public Class HireViewModel
       If retLK IsNot Nothing Then Return retLK.ToList
 
       Dim lklist = TortenixFormLK
-      If lklist IsNot Nothing Then Return lklist.Where(Function(vm) vm.Type = 1).ToList
+      If lklist IsNot Nothing Then Return lklist.Where(Function(vm) Not vm.Archive).ToList
 
       Return Nothing
     End Get
@@ -266,7 +266,7 @@ Partial Public Class HireViewModel
   ReadOnly Property AvailableContactTagLK As List(Of LKContactTagViewModel)
     Get
       If ParentCollection IsNot Nothing Then Return ParentCollection.AvailableContactTagLK
-      Return ContactTagLK.Where(Function(vm) vm.Type = TortenixCoreEnums.ContactTagTypeEnum.Person).ToList
+      Return ContactTagLK.Where(Function(vm) vm.ContactTagType = ContactTagModel.ContactTagTypeEnum.Individual).ToList
     End Get
   End Property
   Public Overloads Property TeacherLK As List(Of LKTeacherViewModel)
@@ -287,7 +287,7 @@ Partial Public Class HireViewModel
   ReadOnly Property AvailableTeacherLK As List(Of LKTeacherViewModel)
     Get
       If ParentCollection IsNot Nothing Then Return ParentCollection.AvailableTeacherLK
-      Return TeacherLK.Where(Function(vm) vm.Type = 1).ToList
+      Return TeacherLK.Where(Function(vm) Not vm.Archive).ToList
     End Get
   End Property
   Public Overloads Property PupilLK As List(Of LKPupilViewModel)
@@ -308,7 +308,7 @@ Partial Public Class HireViewModel
   ReadOnly Property AvailablePupilLK As List(Of LKPupilViewModel)
     Get
       If ParentCollection IsNot Nothing Then Return ParentCollection.AvailablePupilLK
-      Return PupilLK.Where(Function(vm) vm.Type = 1).ToList
+      Return PupilLK.Where(Function(vm) Not vm.Archive).ToList
     End Get
   End Property
   Public Overloads Property SchoolLK As List(Of LKSchoolViewModel)
@@ -329,7 +329,7 @@ Partial Public Class HireViewModel
   ReadOnly Property AvailableSchoolLK As List(Of LKSchoolViewModel)
     Get
       If ParentCollection IsNot Nothing Then Return ParentCollection.AvailableSchoolLK
-      Return SchoolLK.Where(Function(vm) vm.Type = 4).ToList
+      Return SchoolLK.Where(Function(vm) Not vm.Archive).ToList
     End Get
   End Property
   Public Overloads Property GroupLK As List(Of LKGroupViewModel)

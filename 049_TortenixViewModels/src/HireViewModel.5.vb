@@ -580,9 +580,7 @@ Partial Public Class HireViewModel
       If Me.Booker IsNot Nothing Then
         If m_Booker_BookerLK Is Nothing OrElse m_Booker_BookerLK.ID <> Booker Then
           ' The task is not awaited, so the caller gets no result and no exception from it here.
-          Task.Run(Async Function()
-                     Await RetrieveBooker_BookerLKAsync()
-                   End Function)
+          Task.Run(Function() EnsureBooker_BookerLKLoaded())
         End If
       End If
       Return m_Booker_BookerLK

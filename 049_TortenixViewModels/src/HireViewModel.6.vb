@@ -420,10 +420,10 @@ Partial Public Class HireViewModel
         ' changes, the next read starts a load for the new ID.
         If (m_HirerID_ContactLK Is Nothing) OrElse (m_HirerID_ContactLK.ID <> HirerID) Then
           ' Each read that finds no cached contact, or one for another hirer, starts a new
-          ' background load. The getter neither waits for that load nor stores its result, so
-          ' this read returns the current field value, which can be Nothing. Repeated reads
-          ' before the field is set start repeated loads.
-          Task.Run(Function() New LKContactViewModel(New LKContact(HirerID)).SetModel)
+          ' background load. The getter does not wait for that load, so this read returns the
+          ' current field value, which can be Nothing. Repeated reads before the field is set
+          ' start repeated loads.
+          Task.Run(Function() EnsureHirerID_ContactLKLoaded())
         End If
       End If
       Return m_HirerID_ContactLK

@@ -252,7 +252,7 @@ Partial Public Class InsightDocumentReportViewModel
         Abort = False
 
         'Generate a new report from the template
-        m_Report = New InsightReport(Design)
+        m_Report = New InsightReport(CType(Design, InsightReport))
 
         Return True
     End Function

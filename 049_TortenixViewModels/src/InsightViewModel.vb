@@ -650,4 +650,25 @@ Public Class InsightViewModel
 
 #End Region
 
+    ''' <summary>
+    ''' Writes the data grid's rows, as the grid shows them (the first table of the collection's
+    ''' data), to a temporary .csv file and opens it with the program the machine gives .csv
+    ''' files, Excel where it is installed.
+    ''' </summary>
+    Private Sub OpenInExcel(XVM As InsightDocumentDataGridViewModel)
+        Dim Table As DataTable = CType(XVM.InsightDocumentCollectionViewModel.DataSource, DataSet).Tables(0)
+        Dim FileName As String = IO.Path.ChangeExtension(IO.Path.GetTempFileName, ".csv")
+        Using Writer As New IO.StreamWriter(FileName, False, Text.Encoding.UTF8)
+            Writer.WriteLine(String.Join(",", Table.Columns.Cast(Of DataColumn).Select(Function(c) CsvField(c.ColumnName))))
+            For Each Row As DataRowView In XVM.DefaultView
+                Writer.WriteLine(String.Join(",", Row.Row.ItemArray.Select(Function(v) CsvField(If(v Is DBNull.Value, "", v.ToString)))))
+            Next
+        End Using
+        Process.Start(FileName)
+    End Sub
+
+    Private Shared Function CsvField(Value As String) As String
+        Return """" & Value.Replace("""", """""") & """"
+    End Function
+
 End Class
