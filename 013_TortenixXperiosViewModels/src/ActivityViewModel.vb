@@ -1743,7 +1743,7 @@ Partial Public Class ActivityViewModel
                                 If LKActivityViewModelCollection.VMLK IsNot Nothing Then
                                     ' For an existing record, only the model of the matching entry
                                     ' is replaced. Its position and selection stay unchanged.
-                                    Dim CollViewModel As LKActivityViewModel = LKActivityViewModelCollection.VMLK.Where(AddressOf FindMyRecord).FirstOrDefault
+                                    Dim CollViewModel As LKActivityViewModel = LKActivityViewModelCollection.VMLK.Where(Function(x) x.ID = Me.Activity).FirstOrDefault
                                     If CollViewModel IsNot Nothing Then
                                         CollViewModel.LKActivityModel = Model
                                     End If
@@ -1760,7 +1760,7 @@ Partial Public Class ActivityViewModel
             Dim CollViewModel As LKActivityViewModel = Nothing
             If LKActivityViewModelCollection IsNot Nothing Then
                 ' The entry is removed from the list before the delete sync call below is made.
-                CollViewModel = LKActivityViewModelCollection.VMLK.Where(AddressOf FindOtherRecord).FirstOrDefault
+                CollViewModel = LKActivityViewModelCollection.VMLK.Where(Function(x) x.ID = Me.Activity).FirstOrDefault
                 Dim Model As Models.LKActivityModel = CollViewModel.LKActivityModel
                 LKActivityViewModelCollection.VMLK.Remove(CollViewModel)
                 ' After the removal, the current entry is cleared when the filtered list is empty.

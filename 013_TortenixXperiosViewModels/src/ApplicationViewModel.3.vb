@@ -299,23 +299,7 @@ Partial Public Class ApplicationViewModel
                 End If
 
                 ' The InvoiceTransID has been set, so run a Task to retrieve the lookup
-                Dim T As Task = Task.Run(
-                    Async Function()
-                        ' Me.InvoiceTransID is read again when the task runs, not when the
-                        ' getter was called. If the key changes in between, the newer key is
-                        ' loaded. Overlapping loads each write the field, and the last one to
-                        ' finish decides what it holds.
-                        If LookupProvider Is Nothing Then
-                            ' This is raised inside the task, and the getter does not await
-                            ' that task. The code reading the property never receives this
-                            ' exception, and the field keeps its previous value.
-                            Throw New Exception("LookupProvider not specified, cannot load LK in the background.")
-                        End If
-                        ' No matching ViewModel, so retrieve this one
-                        Dim LK As LKDLInvoiceViewModel = Await LookupProvider.LoadNew(Of LKDLInvoiceViewModel)(Me.InvoiceTransID)
-                        ' Assign, no raise event
-                        m_InvoiceTransID_DLInvoiceLK = LK
-                    End Function)
+                Task.Run(Function() EnsureInvoiceTransID_DLInvoiceLKLoadedAsync())
 
             Else
                 ' Nothing set

@@ -645,7 +645,7 @@ End Property
                         Await LKAssessmentViewModelCollection.SetCurrentLKViewModelAsync(LKVM)
                     Else
                         If LKAssessmentViewModelCollection Is Nothing OrElse LKAssessmentViewModelCollection.VMLK Is Nothing Then Exit Function 
-                        Dim _LKViewModel = LKAssessmentViewModelCollection.VMLK.Where(AddressOf MatchesUpdatedLookup).FirstOrDefault()
+                        Dim _LKViewModel = LKAssessmentViewModelCollection.VMLK.Where(Function(x) x.ID = Me.Assessment).FirstOrDefault()
                         If _LKViewModel Is Nothing Then Exit Function 
         
                         _LKViewModel.LKAssessmentModel = LKModel
@@ -656,7 +656,7 @@ End Property
         ElseIf ItemModel.WasDeleted Then
             Dim LKVM As LKAssessmentViewModel = Nothing
             If LKAssessmentViewModelCollection IsNot Nothing Then 
-                LKVM = LKAssessmentViewModelCollection.VMLK.Where(AddressOf MatchesDeletedLookup).FirstOrDefault() 
+                LKVM = LKAssessmentViewModelCollection.VMLK.Where(Function(x) x.ID = Me.Assessment).FirstOrDefault() 
                 Dim VMLKModel = LKVM.LKAssessmentModel 'Ensure that the VMLKModel is still available for reporting in the after delete user code
                 LKAssessmentViewModelCollection.VMLK.Remove(LKVM) 
                 ' Once the entry is removed, an empty filtered list clears the current entry;

@@ -59,9 +59,9 @@ Partial Public Class AuditionApplicantItemViewModelCollection
     'Retrieval and loading of dependencies
     Public Async Function LoadDependantListAsync(ItemList As List(Of AuditionApplicantItemModel)) As Task
         For Each Item In ItemList
-            ' Match on DataIdent so a model already in the list is updated in place rather
-            ' than added again; if several share the ident, only the first is updated.
-            Dim vmItem As AuditionApplicantItemViewModel = Me.VmList.Where(Function(li) li.DataIdent = Item.DataIdent).FirstOrDefault
+            ' Match on AuditionApplicantItem so a model already in the list is updated in place rather
+            ' than added again; if several share the key, only the first is updated.
+            Dim vmItem As AuditionApplicantItemViewModel = Me.VmList.Where(Function(li) li.ID = Item.AuditionApplicantItem).FirstOrDefault
 
             If vmItem Is Nothing Then
                 vmItem = New AuditionApplicantItemViewModel(Me, True, Item, Nothing, False)

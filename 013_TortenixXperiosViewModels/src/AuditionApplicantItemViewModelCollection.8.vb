@@ -38,7 +38,7 @@ Partial Public Class AuditionApplicantItemViewModelCollection
 
                     ' The display name is raised only after the list it depends on has been
                     ' assigned.
-                    Me.RaisePropertyChanged(NameOf(AuditionApplicantItemViewModel.ExamBoard_DisplayName))
+                    Me.RaisePropertyChanged("ExamBoard_DisplayName")
 
                     Dim mdlExamBoardGradesLKListByTypeListContext As ServerLKModelListReplyContext(Of LKExamBoardGradeModel) = Await New ExamBoardGradeProxy(Me.UseMaster).ExamBoardGradeLookupAsync()
                     Dim lstExamBoardGradeLKViewModel As New List(Of LKExamBoardGradeViewModel)
@@ -52,9 +52,9 @@ Partial Public Class AuditionApplicantItemViewModelCollection
                     End If
                     Me.RaisePropertyChanged("AvailableExamBoardGradeLK")
 
-                    Me.RaisePropertyChanged(NameOf(AuditionApplicantItemViewModel.ExamBoardGrade_DisplayName))
+                    Me.RaisePropertyChanged("ExamBoardGrade_DisplayName")
                     ' Both grade display names depend on the grade list, so both are raised.
-                    Me.RaisePropertyChanged(NameOf(AuditionApplicantItemViewModel.ExamBoardGradeCurrentEstimate_DisplayName))
+                    Me.RaisePropertyChanged("ExamBoardGradeCurrentEstimate_DisplayName")
 
                     Dim mdlGenresLKListByTypeListContext As ServerLKModelListReplyContext(Of LKGenreModel) = Await New GenreProxy(Me.UseMaster).GenreLookupAsync()
                     Dim lstGenreLKViewModel As New List(Of LKGenreViewModel)
@@ -68,7 +68,7 @@ Partial Public Class AuditionApplicantItemViewModelCollection
                     End If
                     Me.RaisePropertyChanged("AvailableGenreLK")
 
-                    Me.RaisePropertyChanged(NameOf(AuditionApplicantItemViewModel.Genre_DisplayName))
+                    Me.RaisePropertyChanged("Genre_DisplayName")
 
                     Dim mdlLearningDurationsLKListByTypeListContext As ServerLKModelListReplyContext(Of LKLearningDurationModel) = Await New LearningDurationProxy(Me.UseMaster).LearningDurationLookupAsync()
                     Dim lstLearningDurationLKViewModel As New List(Of LKLearningDurationViewModel)
@@ -82,7 +82,7 @@ Partial Public Class AuditionApplicantItemViewModelCollection
                     End If
                     Me.RaisePropertyChanged("AvailableLearningDurationLK")
 
-                    Me.RaisePropertyChanged(NameOf(AuditionApplicantItemViewModel.LearningDuration_DisplayName))
+                    Me.RaisePropertyChanged("LearningDuration_DisplayName")
 
                     Dim mdlSubjectsLKListByTypeListContext As ServerLKModelListReplyContext(Of LKSubjectModel) = Await New SubjectProxy(Me.UseMaster).SubjectLookupAsync()
                     Dim lstSubjectLKViewModel As New List(Of LKSubjectViewModel)
@@ -96,7 +96,7 @@ Partial Public Class AuditionApplicantItemViewModelCollection
                     End If
                     Me.RaisePropertyChanged("AvailableSubjectLK")
 
-                    Me.RaisePropertyChanged(NameOf(AuditionApplicantItemViewModel.Subject_DisplayName))
+                    Me.RaisePropertyChanged("Subject_DisplayName")
                 End If
                 ' This is reached only after every lookup has been awaited. If any call throws,
                 ' the flag stays False, so the next call fetches all five again; lists assigned

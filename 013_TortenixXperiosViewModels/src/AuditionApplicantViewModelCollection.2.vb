@@ -49,7 +49,7 @@ Partial Public Class AuditionApplicantViewModelCollection
                 ' Is compares object identity, so with ClearList False a model is skipped only
                 ' when that same instance is already held. An equal model from a fresh lookup is
                 ' added again.
-                If ClearList OrElse Me.VmList.Any(Function(m) m.OriginalModel Is Model) = False Then
+                If ClearList OrElse Me.VmList.Any(Function(m) TryCast(m, AuditionApplicantViewModel)?.LKAuditionApplicantViewModel?.LKAuditionApplicantModel Is Model) = False Then
                     Await (New AuditionApplicantViewModel(Me, True, Nothing, New LKAuditionApplicantViewModel With {.LKAuditionApplicantModel = Model}, False)).InitialiseDataloadAsync
                 End If
             Next
@@ -70,7 +70,7 @@ Partial Public Class AuditionApplicantViewModelCollection
             End If
 
             For Each Model In LKRT.ModelList
-                If ClearList OrElse Me.VmList.Any(Function(m) m.OriginalModel Is Model) = False Then
+                If ClearList OrElse Me.VmList.Any(Function(m) TryCast(m, AuditionApplicantViewModel)?.LKAuditionApplicantViewModel?.LKAuditionApplicantModel Is Model) = False Then
                     Await (New AuditionApplicantViewModel(Me, True, Nothing, New LKAuditionApplicantViewModel With {.LKAuditionApplicantModel = Model}, False)).InitialiseDataloadAsync
                 End If
             Next
@@ -90,7 +90,7 @@ Partial Public Class AuditionApplicantViewModelCollection
             End If
 
             For Each Model In LKRT.ModelList
-                If ClearList OrElse Me.VmList.Any(Function(m) m.OriginalModel Is Model) = False Then
+                If ClearList OrElse Me.VmList.Any(Function(m) TryCast(m, AuditionApplicantViewModel)?.LKAuditionApplicantViewModel?.LKAuditionApplicantModel Is Model) = False Then
                     Await (New AuditionApplicantViewModel(Me, True, Nothing, New LKAuditionApplicantViewModel With {.LKAuditionApplicantModel = Model}, False)).InitialiseDataloadAsync
                 End If
             Next

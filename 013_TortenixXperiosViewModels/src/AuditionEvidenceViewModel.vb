@@ -2830,7 +2830,7 @@ Public Class AuditionEvidenceViewModel
             ' Queries by the current AuditionApplicant; with no model and no lookup row, that is
             ' the Guid type's default.
             Dim ServerReply As ServerLKModelReplyContext(Of LKAuditionApplicantModel) =
-                        Await ProxyWrapper.GetLKAuditionApplicantModelAsync(AuditionApplicant)
+                        Await ProxyWrapper.AuditionApplicantLookupItemAsync(AuditionApplicant)
             If ServerReply.Success Then
                 Dim NewViewModel As New LKAuditionApplicantViewModel
                 NewViewModel.LKAuditionApplicantModel = ServerReply.Model

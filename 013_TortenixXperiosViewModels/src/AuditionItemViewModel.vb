@@ -1387,9 +1387,9 @@ Public Class AuditionItemViewModel
         If ParentCollection Is Nothing Then If LookupsLoaded = False Then LookupsLoaded = Await Me.LoadLookupsAsync()
 
         Me.BeforeGetItem()
-        ' MasterModel takes UseMaster, so loading here and saving in SaveDataAsync follow the same
+        ' The proxy takes UseMaster, so loading here and saving in SaveDataAsync follow the same
         ' source choice.
-        Dim rp As ServerModelReplyContext(Of AuditionItemModel) = Await (New AuditionItemProxy With {.MasterModel = UseMaster}).GetAuditionItemModelAsync(ID)
+        Dim rp As ServerModelReplyContext(Of AuditionItemModel) = Await (New AuditionItemProxy(UseMaster)).GetAuditionItemModelAsync(ID)
 
         If rp.Success Then
             ' A successful call with no model means the key does not exist. It becomes a failure
@@ -1452,7 +1452,7 @@ Public Class AuditionItemViewModel
         If rp.Success = False Then Return rp
 
 
-        Dim Proxy As New AuditionItemProxy With {.MasterModel = UseMaster}
+        Dim Proxy As New AuditionItemProxy(UseMaster)
         ' ItemModel must be loaded. A failure here or in the after-update hook returns early, with
         ' Modified still set.
         rp = Await Proxy.UpdateAuditionItemModelAsync(Me.ItemModel)

@@ -208,17 +208,17 @@ Partial Public Class BookingLineViewModel
             ' StartDateOption is a bit set. Each flag is tested on its own and appended in fixed
             ' order (ASAP, then half term, then next term), joined by " And ". For example, ASAP
             ' plus next term gives "Start ASAP And Start Next Term".
-            If (Me.ServiceType_StartDateOption And TortenixCourse.StartDateOptionEnum.StartASAP) <> 0 Then
+            If (Me.ServiceType_StartDateOption And ServiceTypeModel.StartDateOptionEnum.StartASAP) <> 0 Then
                 If str_StartDateOption <> "" Then str_StartDateOption += " And "
                 ' These option texts are fixed English strings and do not go through
                 ' XperiosLanguage the way the labels do.
                 str_StartDateOption += "Start ASAP"
             End If
-            If (Me.ServiceType_StartDateOption And TortenixCourse.StartDateOptionEnum.StartNextHalfTerm) <> 0 Then
+            If (Me.ServiceType_StartDateOption And ServiceTypeModel.StartDateOptionEnum.StartNextHalfTerm) <> 0 Then
                 If str_StartDateOption <> "" Then str_StartDateOption += " And "
                 str_StartDateOption += "Start of Term or Half Term"
             End If
-            If (Me.ServiceType_StartDateOption And TortenixCourse.StartDateOptionEnum.StartNextTerm) <> 0 Then
+            If (Me.ServiceType_StartDateOption And ServiceTypeModel.StartDateOptionEnum.StartNextTerm) <> 0 Then
                 If str_StartDateOption <> "" Then str_StartDateOption += " And "
                 str_StartDateOption += "Start Next Term"
             End If

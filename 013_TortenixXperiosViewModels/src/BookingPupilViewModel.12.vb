@@ -520,11 +520,15 @@ Partial Public Class BookingPupilViewModel
 #Region " Load Methods "
 
     ''' <summary>
-    ''' Loads the contact lookup for this booking pupil with MoveNextSet and IncludeDependants both
-    ''' False, so the dependants of the contact are not requested.
+    ''' Loads the contact lookup for this booking pupil by key when the held one is missing or
+    ''' belongs to another contact; the dependants of the contact are not requested.
     ''' </summary>
     Public Async Function EnsureContact2ID_ContactLKLoadedAsync() As Task
-        Dim reply As Core.ServerLKModelReplyContext(Of LKContactModel) = Await GetLKModelAsync(Of LKContactModel)(LKBookingPupilIDs.Contact2ID_Contact, MoveNextSet:=False, IncludeDependants:=False)
+        If Not Contact2ID.HasValue Then Exit Function
+        If m_Contact2ID_ContactLK Is Nothing OrElse m_Contact2ID_ContactLK.ID <> Contact2ID.Value Then
+            Dim reply As Core.ServerLKModelReplyContext(Of LKContactModel) = Await New ContactProxy(UseMaster).ContactLookupItemAsync(Contact2ID.Value)
+            If reply.Success Then m_Contact2ID_ContactLK = New LKContactViewModel With {.LKContactModel = reply.Model}
+        End If
 
     End Function
 

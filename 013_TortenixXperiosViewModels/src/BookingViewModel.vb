@@ -1944,7 +1944,7 @@ Partial Public Class BookingViewModel
     ''' nothing.
     ''' </summary>
     Protected Friend Async Function GetLinkedTablesAsync() As Task(Of ServerReplyContext)
-        If IncludeDependantsMask And PupilMask.BookingLineModel Then
+        If IncludeDependantsMask And BookingDependantEnum.BookingLineModel Then
             ' Lookups and data-load setup come before the fetch, in this order for each child
             ' type.
             Await BookingLineViewModelCollection.LoadLookupsAsync()
@@ -1962,7 +1962,7 @@ Partial Public Class BookingViewModel
             End Using
         End If
         ' Pupils are fetched only when the pupil bit is set, independent of the line bit.
-        If IncludeDependantsMask And PupilMask.BookingPupilModel Then
+        If IncludeDependantsMask And BookingDependantEnum.BookingPupilModel Then
             Await BookingPupilViewModelCollection.LoadLookupsAsync()
             Await BookingPupilViewModelCollection.InitialiseDataloadAsync()
             Using ServerData = Await BookingPupilViewModelCollection.GetItemsByBookingIDAsync(Me.BookingID, False)
@@ -1983,12 +1983,12 @@ Partial Public Class BookingViewModel
     ''' same mask bits decide which child types are built.
     ''' </summary>
     Protected Overrides Async Function LoadLinkedTablesAsync() As Task(Of ServerReplyContext)
-        If IncludeDependantsMask And PupilMask.BookingLineModel Then
+        If IncludeDependantsMask And BookingDependantEnum.BookingLineModel Then
             Await BookingLineViewModelCollection.LoadDependantListAsync(ItemModel.BookingLineModels)
             ' Refreshed with None here, whereas adding a child refreshes with CurrentPlusNew.
             BookingLineViewModelCollection.RefreshCollectionList(DataEnums.SetCurrentRecordEnum.None)
         End If
-        If IncludeDependantsMask And PupilMask.BookingPupilModel Then
+        If IncludeDependantsMask And BookingDependantEnum.BookingPupilModel Then
             ' Built from ItemModel.BookingPupilModels as returned with the booking.
             Await BookingPupilViewModelCollection.LoadDependantListAsync(ItemModel.BookingPupilModels)
             BookingPupilViewModelCollection.RefreshCollectionList(DataEnums.SetCurrentRecordEnum.None)

@@ -12,7 +12,7 @@ Imports System.Threading.Tasks
 ''' </summary>
 Public Class BusManGroupMemberListViewModel
     Inherits DialogViewModel
-    Implements Tortenix.Xperios.Core.IActivityServiceViewModel
+    Implements IActivityServiceViewModel
 
     Public Sub New()
         MyBase.New
@@ -22,7 +22,7 @@ Public Class BusManGroupMemberListViewModel
         Me.m_SelectedFilter = FilterList.Item(0)
     End Sub
     Private m_ContactLedgerViewModelCollection As ContactLedgerViewModelCollection
-    Public Property ContactLedgerViewModelCollection As ContactLedgerViewModelCollection
+    Public Property ContactLedgerViewModelCollection As ContactLedgerViewModelCollection Implements IActivityServiceViewModel.ContactLedgerViewModelCollection
         Get
             Return Me.m_ContactLedgerViewModelCollection
         End Get
@@ -33,7 +33,7 @@ Public Class BusManGroupMemberListViewModel
         End Set
     End Property
     Private m_DiaryViewModelCollection As DiaryViewModelCollection
-    Public Property DiaryViewModelCollection As DiaryViewModelCollection
+    Public Property DiaryViewModelCollection As DiaryViewModelCollection Implements IActivityServiceViewModel.DiaryViewModelCollection
         Get
             Return Me.m_DiaryViewModelCollection
         End Get
@@ -44,7 +44,7 @@ Public Class BusManGroupMemberListViewModel
         End Set
     End Property
     Private m_ContactActivityViewModelCollection As ContactActivityViewModelCollection
-    Public Property ContactActivityViewModelCollection As ContactActivityViewModelCollection
+    Public Property ContactActivityViewModelCollection As ContactActivityViewModelCollection Implements IActivityServiceViewModel.ContactActivityViewModelCollection
         Get
             Return Me.m_ContactActivityViewModelCollection
         End Get
@@ -55,20 +55,20 @@ Public Class BusManGroupMemberListViewModel
         End Set
     End Property
 
-    Private m_ActivityPlanViewModelCollection As PupilActivityScheduleViewModelCollection
-    Public Property ActivityPlanViewModelCollection As PupilActivityScheduleViewModelCollection
+    Private m_ActivityPlanViewModelCollection As ActivityPlanViewModelCollection
+    Public Property ActivityPlanViewModelCollection As ActivityPlanViewModelCollection Implements IActivityServiceViewModel.ActivityPlanViewModelCollection
         Get
             Return Me.m_ActivityPlanViewModelCollection
         End Get
-        Set(value As PupilActivityScheduleViewModelCollection)
-            If Me.ChangePropertyValue(Of PupilActivityScheduleViewModelCollection)(Me.m_ActivityPlanViewModelCollection, value) Then
+        Set(value As ActivityPlanViewModelCollection)
+            If Me.ChangePropertyValue(Of ActivityPlanViewModelCollection)(Me.m_ActivityPlanViewModelCollection, value) Then
                 RaisePropertyChanged("ActivityPlanViewModelCollection")
             End If
         End Set
     End Property
 
     Private m_PupilActivityViewModelCollection As PupilActivityViewModelCollection
-    Public Property PupilActivityViewModelCollection As PupilActivityViewModelCollection
+    Public Property PupilActivityViewModelCollection As PupilActivityViewModelCollection Implements IActivityServiceViewModel.PupilActivityViewModelCollection
         Get
             Return Me.m_PupilActivityViewModelCollection
         End Get
@@ -80,7 +80,7 @@ Public Class BusManGroupMemberListViewModel
     End Property
 
     Private m_ResourceAssignmentViewModelCollection As ResourceAssignmentViewModelCollection
-    Public Property ResourceAssignmentViewModelCollection As ResourceAssignmentViewModelCollection
+    Public Property ResourceAssignmentViewModelCollection As ResourceAssignmentViewModelCollection Implements IActivityServiceViewModel.ResourceAssignmentViewModelCollection
         Get
             Return Me.m_ResourceAssignmentViewModelCollection
         End Get
@@ -91,24 +91,24 @@ Public Class BusManGroupMemberListViewModel
         End Set
     End Property
 
-    Public ReadOnly Property IsChildOnScheduleView As Boolean
+    Public ReadOnly Property IsChildOnScheduleView As Boolean Implements IActivityServiceViewModel.IsChildOnScheduleView
         Get
             Return False
         End Get
     End Property
-    Public ReadOnly Property IsChildOnDiaryView As Boolean
+    Public ReadOnly Property IsChildOnDiaryView As Boolean Implements IActivityServiceViewModel.IsChildOnDiaryView
         Get
             Return False
         End Get
     End Property
 
-    Public ReadOnly Property IsOnFinanceView As Boolean
+    Public ReadOnly Property IsOnFinanceView As Boolean Implements IActivityServiceViewModel.IsOnFinanceView
         Get
             ' False while no row is current.
             Return Me.PupilActivityViewModelCollection.CurrentListViewModel IsNot Nothing AndAlso Me.PupilActivityViewModelCollection.CurrentListViewModel.OnFinanceTab
         End Get
     End Property
-    Public ReadOnly Property IsOnPaymentScheduleView As Boolean
+    Public ReadOnly Property IsOnPaymentScheduleView As Boolean Implements IActivityServiceViewModel.IsOnPaymentScheduleView
         Get
             Return False
         End Get

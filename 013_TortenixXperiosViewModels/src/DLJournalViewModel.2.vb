@@ -770,6 +770,11 @@ Partial Public Class DLJournalViewModel
 
 	Public Overrides Async Function GetItemAsync(ByVal ID As Guid, Optional ByVal IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
 		Me.IncludeDependantsMask = IncludeDependantsMask
+		' A Cancel on the save-changes question stops the reload, and nothing is fetched.
+		If Not Await UpdateRequiredAsync() Then Return New ServerReplyContext
+		' Lookups load only when the entry has no ParentCollection.
+		If ParentCollection Is Nothing Then LookupsLoaded = Await LoadLookupsAsync()
+
 		BeforeGetItem()
 		Dim Reply = Await New DLJournalProxy(UseMaster, False).GetDLJournalModelAsync(ID)
 		If Reply.Success Then

@@ -1546,12 +1546,18 @@ Partial Public Class DLRefundLineViewModel
     End Function
 
     Public Async Function EnsureCardTransaction_CardTransactionLKLoadedAsync() As Task
-        ' LKDLRefundLineViewModel must be set. A failure is shown to the user rather than
-        ' returned, so callers cannot tell whether the load worked.
-        Dim SR = Await LKDLRefundLineViewModel.EnsureCardTransaction_CardTransactionLKLoadedAsync(ItemModel)
+        ' The lookup is fetched only while a card transaction is set and nothing matching it is
+        ' cached. A failure is shown to the user rather than returned, so callers cannot tell
+        ' whether the load worked; the cached lookup then stays as it was.
+        If CardTransaction Is Nothing Then Return
+        If m_CardTransaction_CardTransactionLK IsNot Nothing AndAlso m_CardTransaction_CardTransactionLK.ID = CardTransaction.Value Then Return
+        Dim SR = Await New CardTransactionProxy(UseMaster, False).CardTransactionLookupItemAsync(CardTransaction.Value)
 
         If Not SR.Success Then
-            DisplayErrorMessage("LoadLookupsAsync Card Transaction", SR)
+            DisplayErrorMessage("LoadLookupsAsync Card Transaction", SR.ErrorContext, Nothing)
+        Else
+            m_CardTransaction_CardTransactionLK = New LKCardTransactionViewModel With {.LKCardTransactionModel = SR.Model}
+            RaisePropertyChanged("CardTransaction_CardTransactionLK")
         End If
     End Function
 

@@ -61,7 +61,7 @@ Partial Public Class DLRefundViewModel
         DLRefundLineViewModel.CardTransaction = Nothing
         DLRefundLineViewModel.TransValue = TransValue
         DLRefundLineViewModel.ManualRef = "Manually Refunded"
-        DLRefundLineViewModel.RefundType = ReceiptType.Manually
+        DLRefundLineViewModel.RefundType = DLRefundLineModel.RefundTypeEnum.Other
         ' The window is closed before the task entry is hidden and the pending count lowered.
         CloseAction.Invoke()
         If CommonTaskViewModel IsNot Nothing Then

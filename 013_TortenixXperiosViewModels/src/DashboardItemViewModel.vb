@@ -1066,9 +1066,9 @@ Partial Public Class DashboardItemViewModel
 
                     Select Case ViewMode
                         Case TortenixCoreEnums.WindowsDisplayMode.SelectView
-                            ' In SelectView the field is hidden only when the type is None.
+                            ' In SelectView the field is hidden only when the type is unset (0).
                             Select Case QueryID_QueryType
-                                Case QueryModel.QueryTypeEnum.None
+                                Case 0
                                     Return False
 
                             End Select
@@ -1320,7 +1320,7 @@ Partial Public Class DashboardItemViewModel
                 Case QueryModel.QuerySectionEnum.Auditions
                     Return "Auditions"
 
-                Case QueryModel.QuerySectionEnum.ExamSessions
+                Case QueryModel.QuerySectionEnum.ExamsSessions
                     Return "Exam Sessions"
 
                 Case QueryModel.QuerySectionEnum.Study
@@ -1356,9 +1356,9 @@ Partial Public Class DashboardItemViewModel
 
                     Select Case ViewMode
                         Case TortenixCoreEnums.WindowsDisplayMode.SelectView
-                            ' In SelectView the field is hidden only when the section is None.
+                            ' In SelectView the field is hidden only when the section is System (0).
                             Select Case QueryID_QuerySection
-                                Case QueryModel.QuerySectionEnum.None
+                                Case QueryModel.QuerySectionEnum.System
                                     Return False
 
                             End Select

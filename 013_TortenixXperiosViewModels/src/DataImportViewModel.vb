@@ -1410,14 +1410,6 @@ Public Class DataImportViewModel
     End Property
 
 
-    Private Sub DefineDirectActivity()
-        Dim childProperties As New Dictionary(Of String, Type)
-        childProperties.Add(NameOf(PupilActivityViewModel.ActivityRate), GetType(Guid?))
-        childProperties.Add(NameOf(PupilActivityViewModel.ApplicationDateTime), GetType(Date))
-        childProperties.Add(NameOf(PupilActivityViewModel.ApplicationRef), GetType(String))
-        childProperties.Add(NameOf(PupilActivityViewModel.ActivityRateDsc), GetType(String))
-
-    End Sub
 
     'Commands...
 
@@ -1560,7 +1552,7 @@ Public Class DataImportViewModel
             Catch ex As Exception
                 ' The failure is logged on the sheet instead of being rethrown, so the loop
                 ' goes on and the other sheets are still queued.
-                Spreadsheet.LogIssue(CrossRefResults.FileAccessError, 0, "", "Can't Open Spreadsheet " & ex.Message)
+                Spreadsheet.LogIssue(-1, 0, "", "Can't Open Spreadsheet " & ex.Message)
             End Try
 
         Next

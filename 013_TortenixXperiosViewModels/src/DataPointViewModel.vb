@@ -508,9 +508,9 @@ Partial Public Class DataPointViewModel
         End Using
     End Function
     Protected Overrides Async Function LoadLinkedTablesAsync() As Task(Of ServerReplyContext)
-        ' This is a bit test on the mask. Events are loaded only when the DataPointEvents bit is
+        ' This is a bit test on the mask. Events are loaded only when the DataPointEventModel bit is
         ' set, and the first event becomes current.
-        If IncludeDependantsMask And LoadDependanciesEnum.DataPointEvents Then
+        If IncludeDependantsMask And DataPointDependantEnum.DataPointEventModel Then
             Await DataPointEventViewModelCollection.LoadDependantListAsync(ItemModel.DataPointEventModels)
             DataPointEventViewModelCollection.RefreshCollectionList(DataEnums.SetCurrentRecordEnum.SetCurrentToFirst)
         End If

@@ -402,7 +402,7 @@ Public Class DayViewModel
 		' Linked items load only for the Organisation type. The task is not awaited, so this
 		' method returns before loading ends.
 		If WeekViewModel.MonthViewModel.YearViewModel.NonWorkingTimeViewModelCollection.NonWorkingTimeType = NonWorkingTimeViewModelCollection.NonWorkingTimeTypeEnum.Organisation Then
-			Task.Run(Async Function() Await LoadLinkedItemsAsync())
+			Task.Run(Function() LoadLinkedItemsAsync())
 		End If
 
 	End Sub

@@ -490,8 +490,8 @@ Partial Public Class DebtorViewModel
     Public Overrides Sub ViewModeChanged()
         MyBase.ViewModeChanged()
         ' Invoices, Ledger and PaymentSchedule are only visible in ViewMode. Any mode change
-        ' therefore returns to Details, so a tab that has been hidden is never left selected.
-        If SelectedTabIndex <> Core.XperiosEnums.ContactTabEnum.Details Then SelectedTabIndex = Core.XperiosEnums.ContactTabEnum.Details
+        ' therefore returns to Details (tab 0), so a tab that has been hidden is never left selected.
+        If SelectedTabIndex <> 0 Then SelectedTabIndex = 0
     End Sub
 
     Public Overrides Async Function GetItemAsync(ID As Guid, Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)

@@ -81,7 +81,7 @@ Partial Public Class DebtorViewModel
                 ' A contact that is itself a venue hides the venue column. Any non-zero result of
                 ' the And test counts as True.
                 If TypeOf Me.RootViewModel Is ContactViewModel Then
-                    If (CType(Me.RootViewModel, ContactViewModel).ContactCategory And ContactCategoryEnum.IsVenue) Then
+                    If (CType(Me.RootViewModel, ContactViewModel).ContactCategory And ContactCategoryEnum.Venue) Then
                         Me.PupilActivityViewModelCollection.ShowVenueInGrid = False
                     End If
                 End If

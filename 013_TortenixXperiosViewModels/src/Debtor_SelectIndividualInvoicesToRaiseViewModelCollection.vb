@@ -43,7 +43,7 @@ Public Class Debtor_SelectIndividualInvoicesToRaiseViewModelCollection
     ''' Nothing in this method touches VmList itself.
     ''' </summary>
     Public Overloads Function Add(ByVal Debtor_SelectIndividualInvoicesToRaiseModel As Debtor_SelectIndividualInvoicesToRaiseModel) As Debtor_SelectIndividualInvoicesToRaiseViewModel
-        Return New Debtor_SelectIndividualInvoicesToRaiseViewModel(ParentCollection:=Me, IsInitialised:=True) With {
+        Return New Debtor_SelectIndividualInvoicesToRaiseViewModel(ParentCollection:=Me, Attach:=True) With {
             .ItemModel = Debtor_SelectIndividualInvoicesToRaiseModel
         }
     End Function
@@ -403,9 +403,9 @@ Public Class Debtor_SelectIndividualInvoicesToRaiseViewModelCollection
             ' is built, so loads never overlap.
             For Each _Item As Debtor_SelectIndividualInvoicesToRaiseModel In ServerReply.ModelList
 
-                ' The new view model is given this collection as its parent and is not added to
-                ' VmList here. Its data load is awaited before the loop moves on.
-                Await New Debtor_SelectIndividualInvoicesToRaiseViewModel(ParentCollection:=Me, IsInitialised:=True) With {
+                ' The new view model is given this collection as its parent and joins VmList
+                ' through its constructor (Attach). Its data load is awaited before the loop moves on.
+                Await New Debtor_SelectIndividualInvoicesToRaiseViewModel(ParentCollection:=Me, Attach:=True) With {
                     .ItemModel = _Item
                 }.InitialiseDataloadAsync()
 

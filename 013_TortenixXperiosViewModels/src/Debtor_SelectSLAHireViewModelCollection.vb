@@ -196,7 +196,7 @@ End Function
             VmList.Clear()
 
             For Each iModel In ServerReply.ModelList
-                Await New Debtor_SelectSLAHireViewModel(Me) With {.ItemModel = iModel}.InitialiseDataloadAsync
+                Await New Debtor_SelectSLAHireViewModel(Me, True) With {.ItemModel = iModel}.InitialiseDataloadAsync
             Next
 
             RaisePropertyChanged("VmList")

@@ -223,7 +223,7 @@ Public Class Debtor_SelectSLAPurchaseViewModelCollection
 
                 VM = New Debtor_SelectSLAPurchaseViewModel(Me, True) With {.ItemModel = Model}
 
-                Call Await VM.InitialiseDataloadAsync()
+                Await VM.InitialiseDataloadAsync()
 
             Next
 

@@ -518,7 +518,7 @@ Public Class DefaultImageViewModel
             If response.Model Is Nothing Then
                 response.ResultInformation = ""
                 response.Success = False
-                response.ErrorContext = New ErrorContext(BuildText.AddVariableIntoText("DefaultImage with ID  Not found", "", "", ID.ToString), "", "")
+                response.ErrorContext = New ErrorContext($"DefaultImage with ID {ID} Not found", "", "")
                 Return response.ToServerReplyContext
             Else
                 ItemModel = response.Model

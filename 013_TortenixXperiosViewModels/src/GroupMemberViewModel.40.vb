@@ -401,21 +401,6 @@ Partial Public Class GroupMemberViewModel
         IncludeDependantsMask = 1
     End Sub
 
-    Public Overrides Async Function EnsurePupilActivityItemLoadedAsync() As Task(Of ServerReplyContext)
-        ' BeforeGetItem must come first so the item load uses mask 1.
-        BeforeGetItem()
-        Return Await LoadLKActivityItemAsync(NameOf(LKGroupMemberViewModel))
-    End Function
-
-    Public Overloads Async Function LoadLookupGroupEvidenceAsync() As Task(Of ServerReplyContext)
-
-        Dim tcs As New TaskCompletionSource(Of ServerReplyContext)()
-
-        ReloadVm("LUGroupEvidenceList")
-
-        Return Await tcs.Task
-
-    End Function
 
 
 #Region "Audition Exceptions"
@@ -434,20 +419,6 @@ Partial Public Class GroupMemberViewModel
 
 #Region "Start Date"
 
-    Public Async Function DefineEditStartDateAsync() As Task(Of ServerReplyContext)
-
-        ' On failure the command's reply is passed back. On success it is replaced by a plain
-        ' success reply.
-        Dim result = Await LKGroupMemberViewModel.ExecuteGlobalCommandAsync(LK_GroupMemberCommand_DefineStartDate)
-        If result.Success Then
-
-        Else
-            Return result
-        End If
-
-
-        Return New ServerReplyContext
-    End Function
 
 
 #End Region

@@ -160,21 +160,44 @@ Partial Public Class GroupMemberViewModel
 
 #Region "Item selected"
 
+    ''' <summary>
+    ''' Loads the member's record when it is not held yet, as the other activity view models do.
+    ''' </summary>
+    Public Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
+        If Me.ItemModel IsNot Nothing Then Return New ServerReplyContext()
+        Return Await GetItemAsync(GroupMemberID)
+    End Function
 
     Public Overrides Async Function GetItemAsync(Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
-        ' Needs a loaded ItemModel whose DataProxy is a GroupMemberProxy. This overload reloads
-        ' the record by the item's own primary key.
-        Dim DataProxy As GroupMemberProxy = CType(ItemModel.DataProxy, GroupMemberProxy)
-        Return Await DataProxy.GetItemAsync(ItemModel.PrimaryKey, IncludeDependantsMask)
+        Return Await GetItemAsync(GroupMemberID, IncludeDependantsMask)
     End Function
 
     ''' <summary>
-    ''' This overload still takes its proxy from ItemModel, so ItemModel must be set even when
-    ''' loading a different ID.
+    ''' A successful reply with no model becomes a not-found failure.
     ''' </summary>
     Public Overrides Async Function GetItemAsync(ID As Guid, Optional IncludeDependantsMask As Integer = 0) As Task(Of ServerReplyContext)
-        Dim DataProxy As GroupMemberProxy = CType(ItemModel.DataProxy, GroupMemberProxy)
-        Return Await DataProxy.GetItemAsync(ID, IncludeDependantsMask)
+        Me.IncludeDependantsMask = IncludeDependantsMask
+        If Not Await UpdateRequiredAsync() Then
+            Return New ServerReplyContext()
+        End If
+        If ParentCollection Is Nothing Then
+            LookupsLoaded = Await LoadLookupsAsync()
+        End If
+        BeforeGetItem()
+        Dim memberReply As ServerModelReplyContext(Of GroupMemberModel) = Await New GroupMemberProxy(UseMaster, False).GetGroupMemberModelAsync(ID)
+        If memberReply.Success Then
+            If memberReply.Model Is Nothing Then
+                memberReply.ResultInformation = ""
+                memberReply.Success = False
+                memberReply.ErrorContext = New ErrorContext(String.Format("GroupMember with ID {0} not found", ID))
+                Return memberReply.ToServerReplyContext()
+            End If
+            ItemModel = memberReply.Model
+            Await LoadLinkedTablesAsync()
+            Await AfterGetItemAsync()
+            Modified = False
+        End If
+        Return memberReply.ToServerReplyContext()
     End Function
 
 #End Region
@@ -197,11 +220,15 @@ Partial Public Class GroupMemberViewModel
         Return SerReply
     End Function
 
+    ''' <summary>
+    ''' Pushes the saved member into the lookup store, or removes it from there.
+    ''' </summary>
     Public Async Function UpdateLKDataAsync(GroupMemberProxy As GroupMemberProxy) As Task
-        ' LKViewModel must already hold an LKGroupMemberModel as its Model, as InitLookupViewModel
-        ' arranges. Otherwise the cast or the member access fails.
-        Dim LK As LKGroupMemberModel = CType(LKViewModel.Model, LKGroupMemberModel)
-        Await LK.SetPupilActivityProxyPropertiesAsync(GroupMemberProxy)
+        If Me.ItemModel.WasAddedOrModified() Then
+            Await GroupMemberProxy.UpdateGroupMemberToSyncAsync(True, Me.ItemModel)
+        ElseIf Me.ItemModel.WasDeleted() Then
+            Await GroupMemberProxy.DeleteGroupMemberToSyncAsync(True, GroupMemberID)
+        End If
     End Function
 
 #Region "Lookups"

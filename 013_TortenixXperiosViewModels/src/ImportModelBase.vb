@@ -3,10 +3,10 @@ Imports Tortenix.Xperios.Core
 Public Class ImportModelBase
     Implements IImportModel
 
-    <Models.Import(InternalColumn:=True)>
+    <Import(InternalColumn:=True)>
     Public Property RowNo As String Implements IImportModel.RowNo
 
-    <Models.Import(InternalColumn:=True)>
+    <Import(InternalColumn:=True)>
     Public Property Validated As Boolean Implements IImportModel.Validated
 
     ''' <summary>

@@ -20,6 +20,7 @@ Public Class OpenAIViewModel
                 ' Any change of role drops the whole chat history. This only runs when a change is
                 ' reported, so reselecting the same template keeps it.
                 Me.ChatSessionItems.Clear()
+                m_Chat.ClearChat()
             End If
         End Set
     End Property
@@ -40,6 +41,9 @@ Public Class OpenAIViewModel
             }
         End Get
     End Property
+
+    ' The assistant's chat service; its template keys are TemplateList's keys.
+    Private ReadOnly m_Chat As New Tortenix.Xperios.OpenAI.TortenixChat
 
     Private m_Prompt As String
     Public Property Prompt As String
@@ -92,10 +96,16 @@ Public Class OpenAIViewModel
         Select Case CStr(Param)
 
             Case "SendPrompt"
+                Dim Question As String = Me.Prompt
                 Me.Prompt = ""
+                ' A chat starts, or starts again after clearing, with the selected role's instructions.
+                If m_Chat.chatMessages.Count = 0 Then m_Chat.OpenChat(CType(SelectedTemplate.Key, Tortenix.Xperios.OpenAI.TortenixChat.TemplateEnum))
+                Me.ChatSessionItems.Add(New ChatSessionItemViewModel(ChatSessionItemViewModel.ResponseTypeEnum.User, Question))
+                Me.ChatSessionItems.Add(New ChatSessionItemViewModel(ChatSessionItemViewModel.ResponseTypeEnum.Assistant, Await m_Chat.SendPromptAsync(Question)))
 
             Case "ClearChat"
                 Me.ChatSessionItems.Clear()
+                m_Chat.ClearChat()
 
         End Select
 
@@ -106,9 +116,10 @@ Public Class OpenAIViewModel
     Public Class ChatSessionItemViewModel
         Inherits BaseViewModel
 
+        Private m_ResponseType As ResponseTypeEnum
         Public ReadOnly Property ResponseType As ResponseTypeEnum
             Get
-
+                Return m_ResponseType
             End Get
         End Property
 
@@ -126,6 +137,12 @@ Public Class OpenAIViewModel
 
         Public Sub New()
             MyBase.New()
+        End Sub
+
+        Public Sub New(ResponseType As ResponseTypeEnum, Text As String)
+            MyBase.New()
+            m_ResponseType = ResponseType
+            m_Text = Text
         End Sub
 
         ''' <summary>

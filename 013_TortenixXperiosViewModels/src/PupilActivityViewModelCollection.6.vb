@@ -8,98 +8,24 @@ Partial Public Class PupilActivityViewModelCollection
     Inherits ListBaseViewModelCollection(Of IPupilActivityViewModel)
     Implements IPupilActivityViewModelCollection, IActivityClientViewModel, IExcelViewModel
 
+    Public Property LoadingPupilActivitytList As Boolean
 
+    ''' <summary>
+    ''' Loads the tuition applications of the plan year's activity plan and academic year
+    ''' </summary>
     Public Async Function PupilActivityLookupByActivityPlanAsync(ActivityPlanYearViewModel As ActivityPlanYearViewModel) As Task(Of ServerReplyContext)
 
-        Dim DiaryProxy As DiaryProxy
-
-        DiaryProxy = New DiaryProxy
-
-        Dim ServerModelRCDiaryCount = Await DiaryProxy.DiaryCountByActivityplanYearIDAsync(ActivityPlanYearViewModel.ActivityPlanYearID, True) 'newest before oldest
-        ' Page 1 with a page size of 100000 is meant to fetch the whole year plan in one call,
-        ' so an entry is only left out if the plan holds more than 100000 of them.
-        Dim ServerModelRCDiary = Await DiaryProxy.DiarySummaryLKListByActivityPlanYearIDAsync(ActivityPlanYearViewModel.ActivityPlanYearID, 1, 100000, True) 'newest before oldest
-
-        ' Diary entries are only walked when both the count lookup and the list lookup
-        ' succeeded. If either fails, this part is skipped and the method goes on to the
-        ' events.
-        If ServerModelRCDiaryCount.Success Then
-            If ServerModelRCDiary.Success Then
-
-                For Each LKDiaryItem As LKDiaryModel In ServerModelRCDiary.ModelList
-
-                    Dim TeacherSummaryList As New List(Of ITeacherSummary)
-
-                    ' One teacher summary list comes back for all diary entries, so filtering
-                    ' by EntityID keeps only this entry's teachers. If the list is Nothing,
-                    ' the result stays an empty list.
-                    If ServerModelRCDiary.TeacherSummaryList IsNot Nothing Then
-                        TeacherSummaryList = (From item In ServerModelRCDiary.TeacherSummaryList.ToList
-                                              Where item.EntityID = LKDiaryItem.DiaryID).ToList
-                    End If
-
-                    Dim LKContact As LKContactModel
-
-                    ' A responsible creator takes precedence over a plain creator. If neither
-                    ' is present, LKContact stays Nothing and no contact is fetched from the
-                    ' server.
-                    LKContact = (From item In LKDiaryItem.LKContactList
-                                 Where item.ContactTypeID = CORE_CONTACTTYPEENUM.RESPONSIBLECREATOR).FirstOrDefault()
-
-                    If LKContact Is Nothing Then
-                        LKContact = (From item In LKDiaryItem.LKContactList
-                                     Where item.ContactTypeID = CORE_CONTACTTYPEENUM.CREATOR).FirstOrDefault()
-                    End If
-
-                    If LKContact IsNot Nothing Then
-
-                        Dim ContactProxy = New ContactProxy
-                        Dim ContactServerRC As ServerModelReplyContext(Of ContactModel)
-
-                        ContactServerRC = Await ContactProxy.ContactByIDAsync(LKContact.ContactID)
-
-                        If ContactServerRC.Success = True Then
-
-                        End If
-
-                    End If
-
-                    ' The ID check runs against every item already in VmList, so an entry
-                    ' loaded earlier is not added a second time.
-                    If Not (From item In Me.VmList Where item.ID = LKDiaryItem.DiaryID).Any Then
-
-
-                    End If
-
-
-                Next
-            End If
-
-        End If
-
-        Dim ServerModelRCDiaryEvent As ServerLKModelListReplyContext(Of LKEventDelegateModel)
-
-        Dim EventDelegateProxy As EventDelegateProxy
-
-        EventDelegateProxy = New EventDelegateProxy
-
-
-        ServerModelRCDiaryEvent = Await EventDelegateProxy.EventDelegateLookupByActivityPlanYearIDAsync(ActivityPlanYearViewModel.ActivityPlanYearID, True) 'newest before oldest
-
-        If ServerModelRCDiaryEvent.Success Then
-
-            For Each LKDiaryeventItem As LKEventDelegateModel In ServerModelRCDiaryEvent.ModelList
-
-                If Not (From item In Me.VmList Where item.ID = LKDiaryeventItem.ID).Any Then
-
-
+        Using TuitionApplicantProxy = New TuitionApplicantProxy
+            Dim LKTuitionList = Await TuitionApplicantProxy.TuitionApplicantLookupByActivityPlanAcademicYearAsync(ActivityPlanYearViewModel.ActivityPlan, ActivityPlanYearViewModel.AcademicYear)
+            If Not LKTuitionList.Success Then Return LKTuitionList.ToServerReplyContext
+            For Each LKModel In LKTuitionList.ModelList
+                If Not (From VM In Me.VmList Where VM.ID = LKModel.ID).Any Then
+                    Dim VM = New TuitionApplicantViewModel(Me, True, Nothing, Nothing, False)
+                    VM.LKViewModel = New LKTuitionApplicantViewModel With {.LKTuitionApplicantModel = LKModel}
                 End If
-
             Next
-        End If
+        End Using
 
-        ' A new reply context is returned on every path, whatever the individual lookups
-        ' reported.
         Return New ServerReplyContext
 
     End Function
@@ -111,7 +37,7 @@ Partial Public Class PupilActivityViewModelCollection
 
         ' The loading flag stays set across all seven lookups and is cleared only after the
         ' last one.
-        MyBase.LoadingPupilActivitytList = True
+        Me.LoadingPupilActivitytList = True
 
         'Load audition applications
         Using AuditionProxy = New AuditionApplicantProxy
@@ -206,7 +132,7 @@ Partial Public Class PupilActivityViewModelCollection
             End If
         End Using
 
-        MyBase.LoadingPupilActivitytList = False
+        Me.LoadingPupilActivitytList = False
 
         ' The caller gets a fresh reply context, so a failed lookup is not reported through
         ' the return value.

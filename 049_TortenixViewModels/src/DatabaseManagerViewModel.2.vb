@@ -28,7 +28,7 @@ Partial Public Class DatabaseManagerViewModel
 
                 ' Without a live connection no validation is done, and the console starts
                 ' straight away.
-                If LiveConnection Then
+                If BaseProxy.LiveConnection Then
 
                     Dim reply As ServerReplyContext = Await Me.ValidateDataConnection
 
@@ -211,7 +211,7 @@ Partial Public Class DatabaseManagerViewModel
                     Dim selectedDatabase As DataConnection = Me.FavoriteDatabaseConnections.Where(Function(x) x.CustomerNo = CDbl(Param)).FirstOrDefault
                     Me.SelectedDataConnection = selectedDatabase
 
-                    If LiveConnection Then
+                    If BaseProxy.LiveConnection Then
 
                         Dim reply2 As ServerReplyContext = Await Me.ValidateDataConnection
 

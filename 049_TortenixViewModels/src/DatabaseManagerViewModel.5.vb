@@ -128,7 +128,7 @@ Partial Public Class DatabaseManagerViewModel
         }
         Dim User As New UserModel With {.UserID = usr.ID, .LicenceAllocated = usr.LicenceAllocated, .Archive = usr.Archive, .ContactModel = UserContact}
         Using pp As New UserRightProxy
-          Dim cmu As ServerLKModelListReplyContext(Of LKUserRightModel) = Await pp.UserRightLookupAsync("tblUserRight.UserID='" & usr.ID.ToString & "'", False)
+          Dim cmu = Await pp.UserRightLookupAsync("tblUserRight.UserID='" & usr.ID.ToString & "'")
           If cmu.Success = False Then Return cmu.ToServerReplyContext
           ' If no rights are found, the user still signs in, but with an empty rights list.
           For Each ur As LKUserRightModel In cmu.ModelList

@@ -19,7 +19,7 @@ Partial Public Class DatabaseManagerViewModel
     Inherits Tortenix.Core.ViewModels.BaseViewModel
     Implements Tortenix.Core.ViewModels.IHelpPopup
 
-    Public Event InitialCoreTableSyncComplete()
+    Public Event InitialCoreTableSyncComplete(sender As Object, e As EventArgs)
 
     Private LKUserViewModelCollection As LKUserViewModelCollection 'This is a list of LKUsers - i.e. user only information | same information as T_User but without login information such as password.|  parses LK data into LKUserModel
     Public Property GetTasksInProgress As Boolean = False
@@ -500,9 +500,10 @@ Partial Public Class DatabaseManagerViewModel
             ' selected main menu item. Otherwise only the total is updated.
             If EnsembleViewModel.ConsoleViewModel.CurrentSelectedMainMenuItem IsNot Nothing Then
                 If EnsembleViewModel.ConsoleViewModel.CurrentSelectedMainMenuItem.ItemKey = "Tasks_Band" Then
-                    ' Sub-items are matched to collections by CollectionListName. A collection
-                    ' with no matching sub-item still counts toward the total.
-                    Dim SuggestionToolBarItem As ToolBarItem = EnsembleViewModel.ConsoleViewModel.CurrentMenuSubItems.Where(Function(y) y.ToolBarItemKey = TaskCollection.CollectionListName).FirstOrDefault
+                    ' Sub-items are matched to collections by TaskType, the key the console
+                    ' gives each task sub-item. A collection with no matching sub-item still
+                    ' counts toward the total.
+                    Dim SuggestionToolBarItem As ToolBarItem = EnsembleViewModel.ConsoleViewModel.CurrentMenuSubItems.Where(Function(y) y.ToolBarItemKey = TaskCollection.TaskType).FirstOrDefault
                     If SuggestionToolBarItem IsNot Nothing Then
                         SuggestionToolBarItem.ButtonCountInfo = TaskCollection.TaskCount
                     End If

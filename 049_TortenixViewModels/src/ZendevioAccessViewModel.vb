@@ -441,7 +441,7 @@ Public Class ZendevioAccessViewModel
 
         Else
             TortenixAccessDisplayMode = TortenixAccessDisplayModeEnum.ViewRecord
-            CurrentListViewModel = New Zendevio.ViewModels.ZendevioContactViewModel(Me, False) With {.ItemModel = ZendevioContactModel}
+            CurrentListViewModel = New Zendevio.ViewModels.ZendevioContactViewModel(Me, False, ZendevioContactModel)
         End If
 
         Me.ContactViewModel = ContactViewModel
@@ -450,6 +450,28 @@ Public Class ZendevioAccessViewModel
         MyBase.Modified = False
         Return ReplyContext
 
+    End Function
+
+    ''' <summary>
+    ''' Before an account is made for the contact: the contact's email, which becomes the
+    ''' account's sign-in, must be given and no other account may use it already (the same
+    ''' check ChangeSignIn makes).
+    ''' </summary>
+    Private Async Function ValidateUser() As Task(Of Boolean)
+        If String.IsNullOrWhiteSpace(ContactViewModel.Email) Then
+            BaseViewModel.DisplayErrorMessage("Create User", "An email address is needed before " & ContactViewModel.DisplayName & " can be given a sign in")
+            Return False
+        End If
+        Dim CheckEmailReplyContext As ServerModelListReplyContext(Of Zendevio.Models.ZendevioContactModel) = Await New ZendevioADProxy().GetUserBySignInAsync(ContactViewModel.Email, Zendevio.Models.ZendevioEnums.ZendevioContactReadEnum.All)
+        If CheckEmailReplyContext.Success = False Then
+            BaseViewModel.DisplayErrorMessage("Get User", "Cannot connect to Zendevio - Please Try Later " & CheckEmailReplyContext.ErrorContext.Message)
+            Return False
+        End If
+        If CheckEmailReplyContext.ModelList.Count > 0 Then
+            BaseViewModel.DisplayErrorMessage("Get User", "This Sign In is already in use by " & CheckEmailReplyContext.ModelList(0).GivenName & " " & CheckEmailReplyContext.ModelList(0).Surname)
+            Return False
+        End If
+        Return True
     End Function
 
     ''' <summary>
@@ -464,7 +486,7 @@ Public Class ZendevioAccessViewModel
 
 
                 Dim ZendevioADProxy As ZendevioADProxy = New ZendevioADProxy()
-                Dim ZendevioResetPasswordReplyContext As ServerReplyContext = Await ZendevioADProxy.ResetUserPasswordAsync(CurrentListViewModel.ZendevioID, CurrentListViewModel.Password, Zendevio.Models.ZendevioEnums.ZendevioContactReadEnum.None, False, "www.portal.example")
+                Dim ZendevioResetPasswordReplyContext As ServerReplyContext = Await ZendevioADProxy.ResetUserPasswordAsync(CurrentListViewModel.ZendevioID, CurrentListViewModel.Password, False)
                 ' A failed reset is reported, yet the mode still returns to ViewRecord. A new
                 ' reset from the toolbar generates a fresh password.
                 If ZendevioResetPasswordReplyContext.Success = False Then
@@ -491,7 +513,7 @@ Public Class ZendevioAccessViewModel
                     Exit Function
                 End If
 
-                Dim ChangeSignInReplyContext As ServerReplyContext = Await ZendevioADProxy.UpdateUserSignInAsync(CurrentListViewModel.ZendevioID, CurrentListViewModel.DisplayName, CurrentListViewModel.NewSignInEmail, Tortenix.Models.WebPortal.WebPortalAddress(ProxyHelper.LiveOrTest, EnsembleViewModel.CurrentCustomer.CustomerPrefix))
+                Dim ChangeSignInReplyContext As ServerReplyContext = Await ZendevioADProxy.UpdateUserSignInAsync(CurrentListViewModel.ZendevioID, CurrentListViewModel.NewSignInEmail)
                 If ChangeSignInReplyContext.Success = False Then
                     BaseViewModel.DisplayErrorMessage("Reset Password", ChangeSignInReplyContext.ErrorContext.Message)
                 Else
@@ -534,7 +556,7 @@ Public Class ZendevioAccessViewModel
                     If CreateZendevioContactReplyContext.Success = True Then
 
                         'Update the model with the ZendevioId
-                        CurrentListViewModel = New Zendevio.ViewModels.ZendevioContactViewModel(Me, True) With {.ItemModel = CreateZendevioContactReplyContext.Model}
+                        CurrentListViewModel = New Zendevio.ViewModels.ZendevioContactViewModel(Me, True, CreateZendevioContactReplyContext.Model)
                         ' The contact's model is also replaced with the server's result, so
                         ' both places hold the issued account.
                         ContactViewModel.ZendevioContactModel = CreateZendevioContactReplyContext.Model
@@ -657,7 +679,7 @@ Public Class ZendevioAccessViewModel
                         End If
 
                         Dim ZendevioContactProxy As New Zendevio.DataProxy.ZendevioContactProxy()
-                        Dim GetZendevioContactByZendevioNameReplyContext As ServerModelListReplyContext(Of Zendevio.Models.ZendevioContactModel) = Await ZendevioContactProxy.GetZendevioContactByZendevioNameAsync(ZendevioContactModel.ZendevioName, False)
+                        Dim GetZendevioContactByZendevioNameReplyContext As ServerModelListReplyContext(Of Zendevio.Models.ZendevioContactModel) = Await ZendevioContactProxy.GetZendevioContactByZendevioNameAsync(ZendevioContactModel.ZendevioName)
 
                         ' The loop ends only when a lookup succeeds with no match. A failed
                         ' lookup is treated like a taken name and moves to the next number.
@@ -677,7 +699,7 @@ Public Class ZendevioAccessViewModel
                     ' Nothing is created on the server here. The proposal is held in
                     ' CurrentListViewModel and on the contact, and AddRecord with Modified
                     ' True lets Save create it.
-                    CurrentListViewModel = New Zendevio.ViewModels.ZendevioContactViewModel(Me, True) With {.ItemModel = ZendevioContactModel}
+                    CurrentListViewModel = New Zendevio.ViewModels.ZendevioContactViewModel(Me, True, ZendevioContactModel)
                     ContactViewModel.ZendevioContactModel = ZendevioContactModel
                     TortenixAccessDisplayMode = TortenixAccessDisplayModeEnum.AddRecord
                     MyBase.Modified = True
