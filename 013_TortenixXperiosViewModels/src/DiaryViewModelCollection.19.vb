@@ -65,6 +65,20 @@ Partial Public Class DiaryViewModelCollection
         If EditDiaryInfoViewModel.ScheduledTime.HasValue AndAlso Entry.StartDateTime.HasValue Then
             Entry.StartDateTime = DateTime.SpecifyKind(Entry.StartDateTime.Value, DateTimeKind.Utc).ToLocalTime().Date.Add(EditDiaryInfoViewModel.ScheduledTime.Value.TimeOfDay).ToUniversalTime()
         End If
+        ' Each teacher row goes back onto the entry InitEdit built it from: the entry itself for a
+        ' teacher's own diary, else the child teacher entry with the row's DiaryID. The entry's own
+        ' task result is written after, so it wins over its row's.
+        For Each Row In EditDiaryInfoViewModel.DiaryTeacherList
+            Dim TeacherEntry = If(Row.DiaryID = Entry.DiaryID, Entry, Entry.ChildTeacherDiaryViewModelList?.FirstOrDefault(Function(x) x.DiaryID = Row.DiaryID))
+            If TeacherEntry Is Nothing Then Continue For
+            TeacherEntry.TeacherID = If(Row.LKTeacherViewModel?.ID, TeacherEntry.TeacherID)
+            TeacherEntry.TeacherContract = Row.LKTeacherContractViewModel?.ID
+            TeacherEntry.TaskResult = Row.LKTaskResultViewModel?.ID
+            TeacherEntry.PaymentType = Row.PaymentType
+            TeacherEntry.AdhocPayment = Row.AdhocPayment
+            TeacherEntry.TravelAllowance = Row.TravelAllowance
+            TeacherEntry.BreakAllowance = Row.BreakAllowance
+        Next
         Entry.TaskResult = EditDiaryInfoViewModel.LKTaskResultViewModel?.ID
         CloseAddDiaryEntry()
     End Sub

@@ -852,10 +852,10 @@ Public Class EditDiaryInfoViewModel
             End If
 
             'Task Result
-            Me.LKTaskResultViewModel = If(Me.SelectedActivity.TaskResult Is Nothing, Nothing, Me.AvailableTaskResultLK.Where(Function(x) x.LKTaskResultNo = Me.SelectedActivity.TaskResult).FirstOrDefault)
+            Me.LKTaskResultViewModel = If(Me.SelectedActivity.TaskResult Is Nothing, Nothing, Me.AvailableTaskResultLK.Where(Function(x) x.ID = Me.SelectedActivity.TaskResult).FirstOrDefault)
 
             'Select visible teacher
-            If Me.SelectedActivity.ContactCategory = ContactCategoryModel.ContactCategoryEnum.Teacher Then
+            If Me.SelectedActivity.ContactCategory = ContactModel.ContactCategoryEnum.Teacher Then
                 ' For a teacher's own diary, the single row is built from the activity itself
                 ' and cannot be deleted.
                 Dim NewDiaryTelacher = New DiaryTeacherViewModel(Me, Me.SelectedActivity) With {.AllowDeleteTeacher = False, .ExistingTeacherRecord = True}

@@ -37,4 +37,19 @@ Public Partial Class EventDelegateViewModel
 
 #End Region
 
+    ''' <summary>
+    ''' The event this delegate belongs to, fetched once when the activity is opened.
+    ''' </summary>
+    Private m_EventViewModel As EventViewModel
+    Public Property EventViewModel As EventViewModel
+        Get
+            Return m_EventViewModel
+        End Get
+        Set(value As EventViewModel)
+            If ChangePropertyValue(m_EventViewModel, value) Then
+                RaisePropertyChanged("EventViewModel")
+            End If
+        End Set
+    End Property
+
 End Class

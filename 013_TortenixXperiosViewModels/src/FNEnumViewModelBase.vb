@@ -87,7 +87,7 @@ Public Class LKLearningMethodViewModelCollection
             Next
         End If
 
-        ' -1 asks for the entry whose ID is mCurrentID to be reselected in the freshly loaded
+        ' -1 asks for the entry whose ID is CurrentLKModel.ID to be reselected in the freshly loaded
         ' list.
         If AutoSelect AndAlso VMLK.Count > 0 Then
             Await SetSelectedAsync(-1)
@@ -102,7 +102,7 @@ Public Class LKLearningMethodViewModelCollection
     Public Overrides Async Function SetSelectedAsync(Index As Integer) As Threading.Tasks.Task
         If Index = -1 Then
             ' When the current ID is not in the filtered list, Nothing is passed on.
-            Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.ID = mCurrentID).FirstOrDefault)
+            Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.ID = CurrentLKModel?.ID).FirstOrDefault)
         Else
             ' The index counts within the filtered and capped list, not within VMLK.
             Await SetCurrentLKViewModelAsync(VMFilteredLK(Index))

@@ -327,7 +327,7 @@ Partial Public Class GroupMemberViewModel
         Else
             ' The Term2 accessors below only read what the lookup already holds and never load it
             ' themselves. Await this method first when a fully loaded invoice line is needed.
-            Await Me.Term2InvoiceLineID_DLInvoiceLineLK.EnsureLoadedAsync()
+            Await Me.Term2InvoiceLineID_DLInvoiceLineLK.EnsureItemLoadedAsync(Me.Term2InvoiceLineID.Value)
         End If
 
     End Function
@@ -1068,5 +1068,13 @@ Partial Public Class GroupMemberViewModel
         End Get
     End Property
 
+
+    ''' <summary>
+    ''' The numeric format for a property's _Formatted text. The term invoice-line amounts carry no
+    ''' format of their own, so they show in general format, as String.Format("{0}") gives them.
+    ''' </summary>
+    Protected Function PropertyFormatNumeric(PropertyName As String) As String
+        Return ""
+    End Function
 
 End Class

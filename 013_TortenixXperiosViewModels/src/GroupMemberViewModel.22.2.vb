@@ -69,11 +69,11 @@ Partial Public Class GroupMemberViewModel
     ''' </summary>
     Public Async Function EnsureTerm1InvoiceLineID_DLInvoiceLineLKLoadedAsync() As System.Threading.Tasks.Task
         ' Reading the property here can itself queue a background load; this then awaits a
-        ' separate load so the caller resumes only after it finishes. With no ID set the property
-        ' returns Nothing, so the loader is still called. A cached record with a different ID is
-        ' not Nothing, so it is not reloaded here.
-        If (Term1InvoiceLineID_DLInvoiceLineLK Is Nothing) Then
-            Await LoadTerm1InvoiceLineID_DLInvoiceLineLKAsync(LKDLInvoiceLineViewModel.DefaultCacheTimeOutMS)
+        ' separate load so the caller resumes only after it finishes. With no ID set there is
+        ' nothing to load. A cached record with a different ID is not Nothing, so it is not
+        ' reloaded here.
+        If (Term1InvoiceLineID_DLInvoiceLineLK Is Nothing) AndAlso Term1InvoiceLineID.HasValue Then
+            Await LookupTerm1InvoiceLine(Term1InvoiceLineID.Value)
         End If
     End Function 'EnsureTerm1InvoiceLineID_DLInvoiceLineLKLoadedAsync
 
@@ -95,7 +95,7 @@ Partial Public Class GroupMemberViewModel
                         Async Function()
                             ' Task.Run runs this on the thread pool, so the result arrives off the
                             ' thread that read the property.
-                            Await LoadTerm1InvoiceLineID_DLInvoiceLineLKAsync(LKDLInvoiceLineViewModel.DefaultCacheTimeOutMS)
+                            Await LookupTerm1InvoiceLine(Term1InvoiceLineID.Value)
                         End Function)
                 End If
             Else

@@ -70,7 +70,7 @@ Partial Public Class GroupMemberViewModel
     Private Sub LoadTerm2InvoiceLineID_DLInvoiceLineLK()
         ' Assigning through the property runs the setter, so the ID check and the Modified
         ' flagging apply to the loaded lookup as well.
-        Term2InvoiceLineID_DLInvoiceLineLK = New LKDLInvoiceLineViewModel(Me, Term2InvoiceLineID)
+        Term2InvoiceLineID_DLInvoiceLineLK = LKDLInvoiceLineViewModel.Current(Term2InvoiceLineID).Result
 
     End Sub
 

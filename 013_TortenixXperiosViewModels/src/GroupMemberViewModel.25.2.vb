@@ -131,7 +131,7 @@ Partial Public Class GroupMemberViewModel
                     ' Load new object and let it be loaded as part of ORM load process
 
                     System.Threading.Tasks.Task.Run(Async Function()
-                                                        Await Me.Term3InvoiceLineID_DLInvoiceLineLK.LoadAsync()
+                                                        Await Me.LookupTerm3InvoiceLine(Me.Term3InvoiceLineID.Value)
                                                     End Function)
 
 

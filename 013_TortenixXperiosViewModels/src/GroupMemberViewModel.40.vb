@@ -401,6 +401,21 @@ Partial Public Class GroupMemberViewModel
         IncludeDependantsMask = 1
     End Sub
 
+    Public Overrides Async Function EnsurePupilActivityItemLoadedAsync() As Task(Of ServerReplyContext)
+        ' BeforeGetItem must come first so the item load uses mask 1.
+        BeforeGetItem()
+        Return Await EnsureItemLoadedAsync()
+    End Function
+
+    ''' <summary>
+    ''' Reloads the member's group evidence list.
+    ''' </summary>
+    Public Overloads Async Function LoadLookupGroupEvidenceAsync() As Task(Of ServerReplyContext)
+        If Me.GroupEvidenceViewModelCollection Is Nothing Then
+            Me.GroupEvidenceViewModelCollection = New GroupEvidenceViewModelCollection(Me.RootViewModel, Me)
+        End If
+        Return Await Me.GroupEvidenceViewModelCollection.GetItemsByGroupMemberIDAsync(Me.GroupMemberID, True)
+    End Function
 
 
 #Region "Audition Exceptions"
@@ -419,7 +434,18 @@ Partial Public Class GroupMemberViewModel
 
 #Region "Start Date"
 
-
+    ''' <summary>
+    ''' Opens start-date editing: the new start date begins at the current one, once the member's
+    ''' record is loaded.
+    ''' </summary>
+    Public Async Function DefineEditStartDateAsync() As Task(Of ServerReplyContext)
+        If Me.ItemModel Is Nothing Then
+            Dim results = Await Me.EnsureItemLoadedAsync()
+            If Not results.Success Then Return results
+        End If
+        If Me.StartDate.HasValue Then Me.NewStartDate = Me.StartDate.Value
+        Return New ServerReplyContext
+    End Function
 
 #End Region
 

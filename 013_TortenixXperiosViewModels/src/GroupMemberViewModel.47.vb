@@ -180,6 +180,15 @@ Partial Public Class GroupMemberViewModel
     End Sub
 
     ''' <summary>
+    ''' The journal is keyed on Booker, falling back to Debtor and then PupilID, as for the other
+    ''' pupil activities.
+    ''' </summary>
+    Public Async Function Contact_LoadActivityJournalAsync() As Task(Of ServerReplyContext)
+        Await Me.ProcessLoadJournalAsync(If(Me.Booker, If(Me.Debtor, Me.PupilID)).Value)
+        Return New ServerReplyContext
+    End Function
+
+    ''' <summary>
     ''' TransferRequired takes precedence over every status. An active member with a FinishDate
     ''' later than today shows "Withdrawing", and one whose FinishDate is today or earlier shows
     ''' "Withdrawn". A FinishDate of tomorrow gives "Withdrawing". Returning False leaves
@@ -223,7 +232,7 @@ Partial Public Class GroupMemberViewModel
                     ' AcademicYear is left as it was.
                     If LkYear Is Nothing Then
                         Me.DisplayMessage("ValidateAsync Start Date", "You have selected an Academic Year yet to be defined")
-                        Me.StartDate = OldValue
+                        Me.StartDate = CObj(OldValue)
                     Else
                         Me.AcademicYear = LkYear.ID
                     End If

@@ -413,7 +413,7 @@ Public Class InsightViewModel
                 Value = False
             End Select
           End If
-        Case IInsightDocumentViewModel.TortenixDocumentTypeEnum.DataGrid
+        Case IInsightDocumentViewModel.TortenixDocumentTypeEnum.Data
           Select Case ToolBarItemKey
             Case "Excel"
               Value = True

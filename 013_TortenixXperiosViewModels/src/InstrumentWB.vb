@@ -617,7 +617,7 @@ Public Class InstrumentWB
                         Me.ParentID = DirectCast(tt, ImportParent).ParentID
                     Else
 
-                        Dim cp = Await New ContactProxy().SelectLookupMatchingIndividualAsync(Me.ParentTitle, Me.ParentFirstName, Me.ParentLastName, ContactClass.Parent,
+                        Dim cp = Await New ContactProxy().SelectLookupMatchingIndividualAsync(Me.ParentTitle, Me.ParentFirstName, Me.ParentLastName, ContactModel.ContactCategoryEnum.Parent,
                                                                                               Me.AddressLine1, Me.PrivateEmail, Me.LandLine, Me.Mobile)
                         If Not cp.Success Then
                             ErrorAction.Invoke(Message & cp.ErrorContext.Message)

@@ -331,7 +331,7 @@ Partial Public Class ProspectusItemViewModel
 			If AvailableSubjectLK Is Nothing OrElse Me.ProspectusItemSubjectViewModelCollection Is Nothing Then
 				Return Nothing
 			Else
-				Return AvailableSubjectLK.Where(Function(x) IsSubjectUnallocated(x)).OrderBy(Function(x) GetSubjectSortKey(x)).ToList()
+				Return AvailableSubjectLK.Where(Function(x) Not Me.ProspectusItemSubjectViewModelCollection.VmList.Any(Function(d) d.Subject = x.ID)).OrderBy(Function(x) x.SubjectDsc).ToList()
 			End If
 		End Get
 	End Property
@@ -381,6 +381,36 @@ Partial Public Class ProspectusItemViewModel
 			End If
 		End Get
 	End Property
+
+	' Rate type "S" is a school billed (indirect) tuition charge, "D" a pupil billed (direct) one;
+	' charge basis "T" is a term rate and "P" a single set price.
+	Private Function IsIndirectTuitionTermRate(x As LKActivityRateViewModel) As Boolean
+		Return Not x.Archive AndAlso x.ActivityRateType = "S" AndAlso x.ActivityRateChargeBasis = "T"
+	End Function
+
+	Private Function IsIndirectTuitionNonTermRate(x As LKActivityRateViewModel) As Boolean
+		Return Not x.Archive AndAlso x.ActivityRateType = "S" AndAlso x.ActivityRateChargeBasis <> "T"
+	End Function
+
+	Private Function IsDirectTuitionTermRate(x As LKActivityRateViewModel) As Boolean
+		Return Not x.Archive AndAlso x.ActivityRateType = "D" AndAlso x.ActivityRateChargeBasis = "T"
+	End Function
+
+	Private Function IsDirectTuitionNonTermRate(x As LKActivityRateViewModel) As Boolean
+		Return Not x.Archive AndAlso x.ActivityRateType = "D" AndAlso x.ActivityRateChargeBasis <> "T"
+	End Function
+
+	Private Function IsScheduledPurchaseOneOffRate(x As LKActivityRateViewModel) As Boolean
+		Return Not x.Archive AndAlso x.ActivityRateChargeBasis = "P"
+	End Function
+
+	Private Function IsScheduledPurchaseTermRate(x As LKActivityRateViewModel) As Boolean
+		Return Not x.Archive AndAlso x.ActivityRateChargeBasis = "T"
+	End Function
+
+	Private Function IsScheduledPurchaseNonTermRate(x As LKActivityRateViewModel) As Boolean
+		Return Not x.Archive AndAlso x.ActivityRateChargeBasis <> "T" AndAlso x.ActivityRateChargeBasis <> "P"
+	End Function
 
 	Public ReadOnly Property ListItemColour As TortenixCoreEnums.StandardColoursEnum
 		Get
@@ -567,7 +597,7 @@ Partial Public Class ProspectusItemViewModel
 	Public ReadOnly Property AdditionalLanguagesList As List(Of ProspectusItemLanguageViewModel)
 		Get
 			If Me.ProspectusItemLanguageViewModelCollection IsNot Nothing Then
-				Return Me.ProspectusItemLanguageViewModelCollection.VmList.Where(Function(x) x.Language <> XperiosViewModel.CurrentConfiguration.Language).OrderBy(Function(x) x.Language_DisplayName).ToList()
+				Return Me.ProspectusItemLanguageViewModelCollection.VmList.Where(Function(x) x.Language <> XperiosViewModel.CurrentConfiguration.Language).OrderBy(Function(x) x.Language_LanguageDsc).ToList()
 			Else
 				Return New List(Of ProspectusItemLanguageViewModel)
 			End If

@@ -73,7 +73,7 @@ Partial Public Class ProspectusItemViewModel
                 ' If ActivityRate1 is not in the list allowed for the new service type, all
                 ' four rates are cleared together so no leftover rate stays set.
                 If ActivityRate1 IsNot Nothing Then
-                    If ActivityRateLKFilteredList.Any(Function(a) a.LookupKey = ActivityRate1) = False Then
+                    If ActivityRateLKFilteredList.Any(Function(a) a.ID = ActivityRate1) = False Then
                         ActivityRate1 = Nothing
                         ActivityRate2 = Nothing
                         ActivityRate3 = Nothing

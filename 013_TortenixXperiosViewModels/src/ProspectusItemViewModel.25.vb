@@ -133,7 +133,7 @@ Partial Public Class ProspectusItemViewModel
        Private Sub DropCommandCommandExecute(Param As Object)
            ' The command returns before the drop finishes, so callers cannot await it or see its
            ' result.
-           Task.Run(Function() Me.DropAsync(Param))
+           Task.Run(Function() Me.DropExecuteAsync(Param))
        End Sub
        ''' <summary>
        ''' The <c>CanExecute</c> method returns a boolean results determining if a given process can be executed.
@@ -152,14 +152,6 @@ Partial Public Class ProspectusItemViewModel
 #Region " Methods "
 
 #Region "LK Lists"
-       Public Async Function EnsureVenueID_ContactLKLoadedAsync() As Task
-
-           Dim List As IList(Of LKContactModel) = Await CType(Bootstrapper.Resolve(GetType(IProspectusViewModelCollection)), IProspectusViewModelCollection).GetLookupByContactCategoryAsync(XperiosEnums.ContactCategoryEnum.Venue)
-           ' The venue lookup is always fetched, but it is merged into the list only when the
-           ' context asks for synchronization.
-           If Me.ParentCollection.Context.ShouldSynchronize Then Await Me.Venue_ContactLKSynchronizeLookupList(List)
-
-       End Function
 #End Region
 
 #Region " Get Hooks "
@@ -265,7 +257,7 @@ Partial Public Class ProspectusItemViewModel
 
        Private Function LKSubjectViewModelFilter(x As LKSubjectViewModel) As Boolean
            ' A subject is offered only if it is not already among this item's filtered subjects.
-           Return Not Me.ProspectusItemSubjectViewModelCollection.VmFilteredList.Where(Function(e) e.Subject = x.LookupID).Any
+           Return Not Me.ProspectusItemSubjectViewModelCollection.VmFilteredList.Where(Function(e) e.Subject = x.ID).Any
 
        End Function
 #End Region

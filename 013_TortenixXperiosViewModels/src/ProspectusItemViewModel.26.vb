@@ -67,14 +67,17 @@ Partial Public Class ProspectusItemViewModel
         Return New ServerReplyContext
     End Function
 
+    ''' <summary>
+    ''' A subject dropped from the unallocated list is added to this item's subjects.
+    ''' </summary>
     Public Async Function DropExecuteAsync(DropDetail As DropDetail) As Task
-        Dim sourceList = TryCast(DropDetail.SourceParent, ProspectusItemSubjectViewModel)
-        'Get the lookup item first
-        Dim virtualLookup = Await ProspectusItemSubjectViewModelCollection.GetLookupBySourceListChildAsync(ProspectusItem,
-                                                                                     sourceList.VmID, True)
-        MoveListItem(Me.ProspectusItemSubjectViewModelCollection, Me.ProspectusItemSubjectUnallocatedList, DropDetail)
-
+        Dim LKSubject = TryCast(DropDetail?.DropData, LKSubjectViewModel)
+        If LKSubject Is Nothing Then Return
+        AddProspectusItemSubject().Subject = LKSubject.ID
+        RaisePropertyChanged("ProspectusItemSubjectUnallocatedList")
+        Await Task.CompletedTask
     End Function
+
     Public Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)
         If Not ItemModel Is Nothing Then Return New ServerReplyContext
         Dim getReply = Await GetItemAsync

@@ -158,12 +158,12 @@ Partial Public MustInherit Class PupilActivityViewModel
     Public ReadOnly Property RelatedInvoices As IEnumerable(Of IContactLedgerViewModel) Implements IPupilActivityViewModel.RelatedInvoices
         Get
             If ParentCollection.ContactLedgerViewModelCollection.VmList.Count <> 0 Then
-                ' Only sundry invoices whose PupilActivityIDList holds this ActivityID are
-                ' returned, oldest TransDate first. Each sundry invoice entry is cast to
+                ' Only debtor ledger invoices whose PupilActivityIDList holds this ActivityID are
+                ' returned, oldest TransDate first. Each invoice entry is cast to
                 ' DLInvoiceViewModel, so an entry of any other type throws InvalidCastException.
                 ' The query is deferred and re-runs against the ledger list every time it is
                 ' enumerated.
-                Return ParentCollection.ContactLedgerViewModelCollection.VmList.Where(Function(x) x.TransType = TransType.ClsSundryInvoice AndAlso CType(x, DLInvoiceViewModel).PupilActivityIDList.Any(Function(z) z = ActivityID)).OrderBy(Function(x) x.TransDate)
+                Return ParentCollection.ContactLedgerViewModelCollection.VmList.Where(Function(x) x.TransType = XperiosEnums.TransTypeEnum.TransInvoice AndAlso CType(x, DLInvoiceViewModel).PupilActivityIDList.Any(Function(z) z = ActivityID)).OrderBy(Function(x) x.TransDate)
             End If
             ' An empty ledger list yields an empty list, never Nothing.
             Dim empty As New List(Of IContactLedgerViewModel)

@@ -74,7 +74,7 @@ Partial Public MustInherit Class PupilActivityViewModel
             Case "InstallmentOption"
                 ' Never editable here. It is shown read-only only when the provider is not direct
                 ' debit, the status condition holds and there is no finish date.
-                Return If(XperiosViewModel.CurrentCustomerModel.PaymentProvider <> TortenixPaymentProviderModel.TortenixPaymentProviderEnum.DirectDebit AndAlso
+                Return If(Not {PaymentProviderEnum.StripeDD, PaymentProviderEnum.ManualDD, PaymentProviderEnum.GoCardless}.Contains(CType(XperiosViewModel.CurrentCustomerModel.PaymentProvider, PaymentProviderEnum)) AndAlso
                           (IsInWaitingOrInValidation OrElse Status = "D" OrElse Status = "O" OrElse IsInActivity) AndAlso
                            Not FinishDate.HasValue, CheckVisibilityEnum.ReadOnlyContent, CheckVisibilityEnum.Hide)
             ' Leaves the decision for unlisted properties to other visibility logic.
@@ -184,6 +184,14 @@ Partial Public MustInherit Class PupilActivityViewModel
         End If
 
     End Sub
+
+    ''' <summary>
+    ''' Recalculates the activity's fees for the calculation term; a failed calculation is shown.
+    ''' </summary>
+    Private Async Function PerformCalculationAsync() As Task
+        Dim CalculationReply = Await CalculateValuesAsync(CalculationAcademicYearTerm)
+        If Not CalculationReply.Success Then DisplayErrorMessage("Calculate Fees", CalculationReply.ErrorContext.Message)
+    End Function
 
     ''' <summary>
     ''' Each header passes a language key with the English text as the second argument. Some keys

@@ -110,9 +110,9 @@ Partial Public Class PupilActivityViewModelCollection
             ' set view mode list
             For Each result In ret_srp.ModelList
                 ' Each VmList item is treated as a TuitionApplicantViewModel and matched on
-                ' its LKTuitionApplicantId.
+                ' its lookup ID.
                 If Not Me.VmList.Any(Function(t As TuitionApplicantViewModel)
-                                         Return t.LKViewModel.LKTuitionApplicantId = result.Identifier
+                                         Return t.LKViewModel.ID = result.ID
                                      End Function) Then
                     Dim new_ta_vm = New TuitionApplicantViewModel(Me, True, Nothing, Nothing, False)
                     new_ta_vm.LKViewModel = New LKTuitionApplicantViewModel With {

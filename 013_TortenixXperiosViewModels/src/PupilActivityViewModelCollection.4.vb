@@ -48,12 +48,12 @@ Partial Public Class PupilActivityViewModelCollection
             ' throws.
             Dim AuditionApplicantVm As AuditionApplicantViewModel = ActivityVm
             ' Only activities that need saving for this action are passed on. An empty list is
-            ' still sent to UpdateListAsync.
+            ' still sent to SaveActivityListAsync.
             If AuditionApplicantVm.PupilActivityModel IsNot Nothing AndAlso AuditionApplicantVm.PupilActivityModel.IsUpdateRequired(ObjectStateAction) Then
                 AuditionApplicantViewModelCollection.VmList.Add(ActivityVm)
             End If
         Next
-        ServerReply = Await AuditionApplicantViewModelCollection.UpdateListAsync(ObjectStateAction)
+        ServerReply = Await SaveActivityListAsync(AuditionApplicantViewModelCollection)
         If Not ServerReply.Success Then Return ServerReply
 
         ' EventDelegate
@@ -65,7 +65,7 @@ Partial Public Class PupilActivityViewModelCollection
                 EventDelegateViewModelCollection.VmList.Add(ActivityVm_EventDelegate)
             End If
         Next
-        ServerReply = Await EventDelegateViewModelCollection.UpdateListAsync(ObjectStateAction)
+        ServerReply = Await SaveActivityListAsync(EventDelegateViewModelCollection)
         If Not ServerReply.Success Then Return ServerReply
 
         ' ExamSessionApplicant
@@ -77,7 +77,7 @@ Partial Public Class PupilActivityViewModelCollection
                 ExamSessionApplicantViewModelCollection.VmList.Add(ActivityVm_ExamSessionApplicant)
             End If
         Next
-        ServerReply = Await ExamSessionApplicantViewModelCollection.UpdateListAsync(ObjectStateAction)
+        ServerReply = Await SaveActivityListAsync(ExamSessionApplicantViewModelCollection)
         If Not ServerReply.Success Then Return ServerReply
 
         ' StudyMember
@@ -89,7 +89,7 @@ Partial Public Class PupilActivityViewModelCollection
                 StudyMemberViewModelCollection.VmList.Add(ActivityVm_StudyMember)
             End If
         Next
-        ServerReply = Await StudyMemberViewModelCollection.UpdateListAsync(ObjectStateAction)
+        ServerReply = Await SaveActivityListAsync(StudyMemberViewModelCollection)
         If Not ServerReply.Success Then Return ServerReply
 
         ' GroupMember
@@ -101,7 +101,7 @@ Partial Public Class PupilActivityViewModelCollection
                 GroupMemberViewModelCollection.VmList.Add(ActivityVm_GroupMember)
             End If
         Next
-        ServerReply = Await GroupMemberViewModelCollection.UpdateListAsync(ObjectStateAction)
+        ServerReply = Await SaveActivityListAsync(GroupMemberViewModelCollection)
         If Not ServerReply.Success Then Return ServerReply
 
         ' Tuition Applicant and Hire
@@ -121,14 +121,14 @@ Partial Public Class PupilActivityViewModelCollection
                 ' A hire that has not changed is still saved when a resource assignment points at
                 ' its hire id, so that hire is saved before those assignments.
                 If HireVm.ItemModel.IsUpdateRequired(ObjectStateAction) OrElse
-                        (ResourceAssignmentViewModelCollection IsNot Nothing AndAlso ResourceAssignmentViewModelCollection.VmList.Any(Function(v) v.HireId = HireVm.ItemModel.Hire)) Then
+                        (ResourceAssignmentViewModelCollection IsNot Nothing AndAlso ResourceAssignmentViewModelCollection.VmList.Any(Function(v) v.HireId = HireVm.ItemModel.HireID)) Then
                     HireViewModelCollection.VmList.Add(HireVm)
                 End If
             End If
         Next
         ' Hires collected in this loop are saved later, after the tuition applicants, together
         ' with the flow hires below.
-        ServerReply = Await TuitionApplicantViewModelCollection.UpdateListAsync(ObjectStateAction)
+        ServerReply = Await SaveActivityListAsync(TuitionApplicantViewModelCollection)
         If Not ServerReply.Success Then Return ServerReply
 
         ' ResourceAssignmentModel
@@ -138,13 +138,13 @@ Partial Public Class PupilActivityViewModelCollection
             ' is not added twice.
             If Not HireViewModelCollection.VmList.Any(Function(x) x Is FlowViewModel) AndAlso FlowViewModel.ItemModel IsNot Nothing Then
                 If FlowViewModel.ItemModel.IsUpdateRequired(ObjectStateAction) OrElse
-                        (ResourceAssignmentViewModelCollection IsNot Nothing AndAlso ResourceAssignmentViewModelCollection.VmList.Any(Function(v) v.HireId = FlowViewModel.ItemModel.Hire)) Then
+                        (ResourceAssignmentViewModelCollection IsNot Nothing AndAlso ResourceAssignmentViewModelCollection.VmList.Any(Function(v) v.HireId = FlowViewModel.ItemModel.HireID)) Then
                     HireViewModelCollection.VmList.Add(FlowViewModel)
                 End If
             End If
         Next
         ' Hires are saved after tuition applicants and before resource assignments.
-        ServerReply = Await HireViewModelCollection.UpdateListAsync(ObjectStateAction)
+        ServerReply = Await SaveActivityListAsync(HireViewModelCollection)
         If Not ServerReply.Success Then Return ServerReply
 
         If ResourceAssignmentViewModelCollection IsNot Nothing Then
@@ -166,5 +166,18 @@ Partial Public Class PupilActivityViewModelCollection
 
     End Function
 
+    ''' <summary>
+    ''' Saves each activity of a category collection through its own view model and returns the
+    ''' first failed reply. (The category collections inherit this class, so their UpdateListAsync
+    ''' would come back here.)
+    ''' </summary>
+    Private Shared Async Function SaveActivityListAsync(ActivityCollection As PupilActivityViewModelCollection) As Task(Of ServerReplyContext)
+        Dim ServerReply As New ServerReplyContext
+        For Each Vm As ListModifyItemBaseViewModel In ActivityCollection.VmList
+            ServerReply = Await Vm.SaveDataAsync()
+            If Not ServerReply.Success Then Return ServerReply
+        Next
+        Return ServerReply
+    End Function
 
 End Class

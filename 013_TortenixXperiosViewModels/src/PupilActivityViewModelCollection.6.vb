@@ -11,6 +11,14 @@ Partial Public Class PupilActivityViewModelCollection
     Public Property LoadingPupilActivitytList As Boolean
 
     ''' <summary>
+    ''' Makes the activity current and the chosen related invoice the ledger's current item.
+    ''' </summary>
+    Public Async Function ChangeCurrentPupilActivity(PupilActivityViewModel As IPupilActivityViewModel, RelatedInvoice As DLInvoiceViewModel) As Task
+        If Not Equals(CurrentListViewModel, PupilActivityViewModel) Then Await SetCurrentListItemAsync(PupilActivityViewModel)
+        Await ContactLedgerViewModelCollection.SetCurrentListItemAsync(RelatedInvoice)
+    End Function
+
+    ''' <summary>
     ''' Loads the tuition applications of the plan year's activity plan and academic year
     ''' </summary>
     Public Async Function PupilActivityLookupByActivityPlanAsync(ActivityPlanYearViewModel As ActivityPlanYearViewModel) As Task(Of ServerReplyContext)

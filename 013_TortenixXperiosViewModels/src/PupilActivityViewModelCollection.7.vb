@@ -119,8 +119,8 @@ Partial Public Class PupilActivityViewModelCollection
                 ' the same ID in one reply are both added.
                 Dim vms As List(Of IPupilActivityViewModel) = Me.VmList.ToList
                 For Each model As LKTuitionApplicantModel In tuitionApplicantReply.ModelList
-                    ' Matching is by TuitionApplicantID only.
-                    If Not vms.Where(Function(v) CType(v.LKModel, LKTuitionApplicantModel).TuitionApplicantID = model.TuitionApplicantID).Any Then
+                    ' Matching is by ID only.
+                    If Not vms.Where(Function(v) v.ID = model.ID).Any Then
                         Dim vm As TuitionApplicantViewModel = New TuitionApplicantViewModel(Me, True, Nothing, New LKTuitionApplicantViewModel With {.LKTuitionApplicantModel = model}, False)
                     End If
                 Next

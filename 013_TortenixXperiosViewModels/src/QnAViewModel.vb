@@ -319,7 +319,7 @@ Public Class QnAViewModel
         Get
             Dim Formatted As String = ""
 
-            For Each Question In Questions
+            For Each Question As String In Questions
                 ' Questions are joined with vbNewLine and no trailing break. If the first
                 ' question is empty, Formatted stays "", so the next question gets no line
                 ' break before it.

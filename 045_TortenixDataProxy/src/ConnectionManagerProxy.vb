@@ -6,6 +6,14 @@ Public Class ConnectionManagerProxy
     Inherits TortenixBaseProxy
 
     ''' <summary>
+    ''' Tests whether the service can be reached; BaseProxy.LiveConnection is set to the answer
+    ''' (the console shows it as the connection state).
+    ''' </summary>
+    Public Async Function CheckConnection() As Task(Of ServerReplyContext)
+        Return Await CheckConnectionAsync()
+    End Function
+
+    ''' <summary>
     ''' Refreshes cached connection data on APIService, then on APIConnector, for one customer. An
     ''' exception in the first call returns at once and skips the second call, but a non-success
     ''' status code does not.

@@ -1707,7 +1707,7 @@ Public Class ConsoleViewModel
                                  'The file hasn't been downloaded so lets download it
                                  Dim NewFileName As String = Path.Combine(di.FullName, WelcomeImage)
 
-                                 Dim UriReply As Core.ServerURIReplyContext = Await DataProxy.GetContainerSecureURIAsync(Tortenix.Xperios.Core.DataEnums.AzureStoreAccountEnum.Ensemble, "ensemble", "WelcomeImages", WelcomeImage, 60)
+                                 Dim UriReply As Tortenix.Xperios.Core.ServerURIReplyContext = Await DataProxy.GetContainerSecureURIAsync(Tortenix.Xperios.Core.DataEnums.AzureStoreAccountEnum.Ensemble, "ensemble", "WelcomeImages", WelcomeImage, 60)
 
                                  If Not UriReply.Success Then
                                      EnsembleViewModel.LogError(UriReply.ErrorContext)
@@ -2516,7 +2516,7 @@ Public Class ConsoleViewModel
             ' The mode switches before the utility is created. The menu item and session are set
             ' last, once the panel exists.
             DisplayMode = DisplayModeEnum.UtilityDisplay
-            U.UtilityViewModelCreate(SelectedMenuItem)
+            U.MenuItem = SelectedMenuItem
             'Set the navigation to the utility view
             CollectionDisplayContainerViewModel.MenuItem = SelectedMenuItem
             CollectionDisplayContainerViewModel.StartSession()
@@ -2532,7 +2532,7 @@ Public Class ConsoleViewModel
             ' Assistance always opens a support-issue list in list display mode.
             Dim I As New IssueViewModelCollection(TortenixEnums.OperationModeEnum.SupportIssue)
 
-            Dim V As Object = DirectCast(Bootstrapper.Resolve(GetType(IViewLoader)), IViewLoader).GetMenuListView("Assistance")
+            Dim V As Object = DirectCast(Bootstrapper.Resolve(GetType(IViewLoader)), IViewLoader).GetMenuItemListView("Assistance")
 
             If V Is Nothing Then
                 DisplayErrorMessage("Load View ", "View for Assistance not implemented yet or cannot be displayed due to the error")
@@ -2602,7 +2602,7 @@ Public Class ConsoleViewModel
 
             'Load the main view
 
-            Dim V As Object = DirectCast(Bootstrapper.Resolve(GetType(IViewLoader)), IViewLoader).GetCoreView("TaskContainerView")
+            Dim V As Object = DirectCast(Bootstrapper.Resolve(GetType(IViewLoader)), IViewLoader).GetCoreView("TaskContainerView", EnsembleViewModel.TasksViewModel)
 
             If V Is Nothing Then
                 DisplayErrorMessage("Load View ", "Task Container View not found")
@@ -2907,10 +2907,24 @@ Public Class ConsoleViewModel
 #Region "Menu Functions"
 
     ''' <summary>
+    ''' The console window's width, set by its view whenever the window is sized. The panels that
+    ''' show only on a wide screen (800 and over) read it.
+    ''' </summary>
+    Public Property ActualWidth As Double
+        Get
+            Return m_ActualWidth
+        End Get
+        Set(value As Double)
+            If ChangePropertyValue(m_ActualWidth, value) Then SizeChanged()
+        End Set
+    End Property
+    Private m_ActualWidth As Double
+
+    ''' <summary>
     ''' Every property that reads ActualWidth must be raised here, or its binding will not update on
     ''' resize.
     ''' </summary>
-    Protected Overrides Sub SizeChanged()
+    Protected Sub SizeChanged()
         RaisePropertyChanged("LookupPanelVisible")
         RaisePropertyChanged("DataPanelVisible")
         RaisePropertyChanged("SplitterVisible")
