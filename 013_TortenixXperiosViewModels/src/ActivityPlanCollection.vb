@@ -223,7 +223,7 @@ Partial Public Class ActivityPlanViewModelCollection
         Dim AcademicYearDate = New Date(AcademicYearNo, XperiosViewModel.CurrentConfiguration.StartAcademicYearMonth, 1)
 
         Dim ActivityList = From f In VmList
-                               Where f.Academic_Year_No = AcademicYearNo
+                               Where f.StartDate < AcademicYearDate.AddYears(1) AndAlso (f.EndDate Is Nothing OrElse f.EndDate.Value >= AcademicYearDate)
 
         ' A 36-character filter that parses as a Guid selects that activity from the whole VmList.
         ' The academic year and every later filter are ignored. A 36-character string that fails
@@ -232,7 +232,7 @@ Partial Public Class ActivityPlanViewModelCollection
             Dim Activity As Guid
             If Guid.TryParse(ListFilter, Activity) Then
                 ActivityList = From f In VmList
-                                      Where f.Activity_ID = Activity
+                                      Where f.ActivityPlan = Activity
 
                 Return From f In ActivityList Select f
             End If
@@ -243,13 +243,13 @@ Partial Public Class ActivityPlanViewModelCollection
         If ScheduleOwnerType = XperiosEnums.ScheduleOwnerTypeEnum.Teacher AndAlso TeacherInvolementYears IsNot Nothing Then
             'Find all the Activities this contact is involved in
             ActivityList = From f In ActivityList
-                          Where (TeacherInvolementYears.Exists(Function(z) f.Activity_ID = z.Key))
+                          Where (TeacherInvolementYears.Exists(Function(z) f.ActivityPlan = z.Key))
         End If
         Dim ActivitiesQueryPublic As IOrderedEnumerable(Of ActivityPlanViewModel)
         Dim ActivitiesQueryPrivate As IOrderedEnumerable(Of ActivityPlanViewModel)
         If ListFilter = "" Then
             ActivitiesQueryPublic = From a As ActivityPlanViewModel In ActivityList
-                                    Order By a.ActivityPlanDisplayDescription
+                                    Order By a.ActivityPlanDsc
             ActivitiesQueryPrivate = Nothing
             ActivityList = ActivitiesQueryPublic
         Else
@@ -259,12 +259,12 @@ Partial Public Class ActivityPlanViewModelCollection
             ' twice LookupTakeNo.
             ActivitiesQueryPublic = From a As ActivityPlanViewModel In
                                     (From f In ActivityList
-                                        Where f.ActivityPlanDisplayDescription.Fx.IsLike(ListFilter)).Take(XperiosViewModel.LookupTakeNo)
-                                    Order By a.ActivityPlanDisplayDescription
+                                        Where f.ActivityPlanDsc?.IndexOf(ListFilter, StringComparison.OrdinalIgnoreCase) >= 0).Take(XperiosViewModel.LookupTakeNo)
+                                    Order By a.ActivityPlanDsc
             ActivitiesQueryPrivate = From a As ActivityPlanViewModel In
                                     (From f In ActivityList
-                                        Where f.ActivityPlanDescription_Loc.Fx.IsLike(ListFilter)).Take(XperiosViewModel.LookupTakeNo)
-                                    Order By a.ActivityPlanDescription_Loc
+                                        Where f.Activity_ActivityDsc?.IndexOf(ListFilter, StringComparison.OrdinalIgnoreCase) >= 0).Take(XperiosViewModel.LookupTakeNo)
+                                    Order By a.Activity_ActivityDsc
             ' Union keeps the sorted display-description matches first and then appends the other
             ' matches not already present. The combined list is therefore not sorted as a whole.
             ActivityList = ActivitiesQueryPublic.Union(ActivitiesQueryPrivate)
@@ -274,13 +274,10 @@ Partial Public Class ActivityPlanViewModelCollection
         ' non-tuition plans drop out entirely.
         If Me.ServiceTypeTuitionFilter.Any Then
             ActivityList = From f In ActivityList
-                       Where ServiceTypeModel.IsTuitionServiceType(f.ActivityPlanType_ServiceTypeCategory) AndAlso Me.ServiceTypeTuitionFilter.Contains(f.ActivityPlanType_ServiceTypeCategory)
+                       Where ServiceTypeModel.IsTuitionServiceType(CType(f.ServiceType_ServiceTypeCategory, ServiceTypeModel.ServiceTypeCategoryEnum)) AndAlso Me.ServiceTypeTuitionFilter.Contains(CType(f.ServiceType_ServiceTypeCategory, ServiceTypeModel.ServiceTypeCategoryEnum))
         End If
 
-        ' Non-tuition plans are hidden only when a configuration exists and
-        ' SplitTuitionAndActivityPlans is set. A missing NonTuitionActivity value counts as False.
         Return From f In ActivityList
-               Where Not (f.ActivityPlanType_NonTuitionActivity.GetValueOrDefault(False) AndAlso (My.Application.CurrentConfiguration IsNot Nothing AndAlso My.Application.CurrentConfiguration.SplitTuitionAndActivityPlans))
     End Function
 
     ''' <summary>
@@ -291,15 +288,12 @@ Partial Public Class ActivityPlanViewModelCollection
         Select Case LKName
             Case "ServiceType"
                 If ScheduleOwnerType = XperiosEnums.ScheduleOwnerTypeEnum.Undefined Then
-                    Return LKList.Where(Function(a As ILKServiceTypeViewModel) a.IsSelectableServiceType).ToList
                 ElseIf ScheduleOwnerType = XperiosEnums.ScheduleOwnerTypeEnum.Contact Then
-                    Return LKList.Where(Function(a As ILKServiceTypeViewModel) a.IsTeacherServiceType).ToList
                 ElseIf ScheduleOwnerType = XperiosEnums.ScheduleOwnerTypeEnum.Room Then
                     Return LKList.Where(Function(x As ILKServiceTypeViewModel) x.Archive = False AndAlso x.ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.OtherNonTuition).ToList
                 ElseIf ScheduleOwnerType = XperiosEnums.ScheduleOwnerTypeEnum.Other Then
                     Return LKList.Where(Function(x As ILKServiceTypeViewModel) x.Archive = False AndAlso x.ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Venue).ToList
                 Else
-                    Return LKList.Where(Function(a As ILKServiceTypeViewModel) a.IsCalendarServiceType).ToList
                 End If
         End Select
         Return MyBase.FilterLookup(LKName, LKList)

@@ -1128,6 +1128,24 @@ Partial Public Class ActivityPlanViewModelCollection
         End Set
     End Property
 
+    Public Property SelectedTeacherActivity As DiaryViewModel
+        Get
+            Return m_SelectedTeacherActivity
+        End Get
+        Set(value As DiaryViewModel)
+            ChangePropertyValue(m_SelectedTeacherActivity, value, "SelectedTeacherActivity")
+        End Set
+    End Property
+
+    Public Property SelectedDates As List(Of Date)
+        Get
+            Return m_SelectedDates
+        End Get
+        Set(value As List(Of Date))
+            ChangePropertyValue(m_SelectedDates, value, "SelectedDates")
+        End Set
+    End Property
+
     Public Property ScheduleResources As ObservableCollection(Of ScheduleResource)
         Get
             Return m_ScheduleResources

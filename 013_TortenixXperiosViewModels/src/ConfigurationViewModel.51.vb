@@ -276,9 +276,7 @@ Partial Public Class ConfigurationViewModel
     Public ReadOnly Property PupilConsent6ServiceType_Archive_Label As String
         Get
             Dim result As String = ""
-            ' NameOf passes only the member name, so renaming the Archive property changes the key
-            ' that UserGetLabelDsc and UserCodeCheckVisibility are asked about.
-            If (Me.UserGetLabelDsc(NameOf(Me.PupilConsent6ServiceType_Archive), result)) Then
+            If (Me.UserGetLabelDsc("PupilConsent6ServiceType_Archive", result)) Then
                 Return result
             End If
             Return XperiosLanguage.GetLanguageString("Archive", "Archive")
@@ -286,7 +284,7 @@ Partial Public Class ConfigurationViewModel
     End Property
     Public ReadOnly Property PupilConsent6ServiceType_Archive_Visible As Boolean
         Get
-            Select Case Me.UserCodeCheckVisibility(NameOf(Me.PupilConsent6ServiceType_Archive))
+            Select Case Me.UserCodeCheckVisibility("PupilConsent6ServiceType_Archive")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -471,7 +469,7 @@ Partial Public Class ConfigurationViewModel
     Public ReadOnly Property ExemptVATCode_Archive_Label As String
         Get
             Dim result As String = ""
-            If (Me.UserGetLabelDsc(NameOf(Me.ExemptVATCode_Archive), result)) Then
+            If (Me.UserGetLabelDsc("ExemptVATCode_Archive", result)) Then
                 Return result
             End If
             Return XperiosLanguage.GetLanguageString("Archive", "Archive")
@@ -479,7 +477,7 @@ Partial Public Class ConfigurationViewModel
     End Property
     Public ReadOnly Property ExemptVATCode_Archive_Visible As Boolean
         Get
-            Select Case Me.UserCodeCheckVisibility(NameOf(Me.ExemptVATCode_Archive))
+            Select Case Me.UserCodeCheckVisibility("ExemptVATCode_Archive")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show
@@ -633,7 +631,7 @@ Partial Public Class ConfigurationViewModel
         End Get
     End Property
 
-    Public Property CultureDef As CultureDef
+    Public Property CultureDef As Culture.CultureDef
         Get
             If Bootstrapper.IsDesignMode Then
                 Return Nothing
@@ -642,7 +640,7 @@ Partial Public Class ConfigurationViewModel
             ' selected country is still returned.
             Return (From X In Culture.CultureDefList Where X.[CultureCode] = Me.CultureCode).FirstOrDefault
         End Get
-        Set(value As CultureDef)
+        Set(value As Culture.CultureDef)
             ' Nothing is ignored here, as in Country, so the culture cannot be cleared through
             ' this property.
             If value IsNot Nothing Then
@@ -677,10 +675,10 @@ Partial Public Class ConfigurationViewModel
         Get
             If Me.LanguageViewModelCollection IsNot Nothing Then
                 ' A supported language counts as unallocated when it is not the main language
-                ' (matched by two-letter code) and has no entry in VmList (matched by GUID).
+                ' (matched by two-letter code) and has no entry in VmList (matched by code).
                 ' VmList is used rather than the filtered list, so languages hidden by a filter
                 ' still count as allocated. A new list, sorted by name, is built on each read.
-                Return (From x In Culture.ZendevioSupportedLanguageList Where x.Language2Code <> Me.Language_LanguageCode AndAlso Not (From y In Me.LanguageViewModelCollection.VmList Where y.Language = x.GUID).Any Order By x.LanguageName).ToList
+                Return (From x In Culture.ZendevioSupportedLanguageList Where x.Language2Code <> Me.Language_LanguageCode AndAlso Not (From y In Me.LanguageViewModelCollection.VmList Where y.LanguageCode = x.Language2Code).Any Order By x.LanguageName).ToList
             End If
             Return Nothing
         End Get

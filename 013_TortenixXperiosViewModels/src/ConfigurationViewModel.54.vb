@@ -181,5 +181,17 @@ Partial Public Class ConfigurationViewModel
         End Select
     End Function
 
+    ''' <summary>
+    ''' The customer's payment provider decides which payment fields show: their visibility is
+    ''' read again when it changes.
+    ''' </summary>
+    Public Sub PaymentProviderChanged()
+        RaisePropertyChanged("DDFirstMonth_Visible")
+        RaisePropertyChanged("DDDayOfMonth_Visible")
+        RaisePropertyChanged("DDMandateFormLink_Visible")
+        RaisePropertyChanged("AutoCollectPayments_Visible")
+        RaisePropertyChanged("InstallmentOption_Visible")
+    End Sub
+
 
 End Class

@@ -133,7 +133,7 @@ Partial Public Class ConfigurationViewModel
 
             Using lConnectionManagerProxy As New ConnectionManagerProxy
 
-                lServerReply = Await lConnectionManagerProxy.RefeshAPICacheAsync(XperiosViewModel.CurrentCustomerModel.CustomerID)
+                lServerReply = Await lConnectionManagerProxy.RefeshAPICache(XperiosViewModel.CurrentCustomerModel.CustomerID)
 
             End Using
 

@@ -125,7 +125,7 @@ Partial Public Class ConfigurationViewModel
 
                 Using DP As New ConnectionManagerProxy
                     'Refresh
-                    Dim SRC = Await DP.RefeshAPICacheAsync(XperiosViewModel.CurrentCustomerModel.CustomerID)
+                    Dim SRC = Await DP.RefeshAPICache(XperiosViewModel.CurrentCustomerModel.CustomerID)
                     If SRC.Success Then DisplayMessage("Refresh Keys", "Api Keys have been Refreshed")
 
                 End Using

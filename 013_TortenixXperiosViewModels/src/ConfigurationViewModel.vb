@@ -64,7 +64,7 @@ Partial Public Class ConfigurationViewModel
     Private m_HTMLSave As Boolean
 
     Private m_CurrentLanguageViewModel As LanguageViewModel
-    Private m_SelectedLanguage As Tortenix.Xperios.Core.Culture.Language
+    Private m_SelectedLanguage As Culture.Language
     Private m_Assembly As System.Reflection.Assembly
 
 #End Region

@@ -106,7 +106,7 @@ Partial Public Class ContactViewModel
 							' Matched by ContactID. If no entry matches, the list is left
 							' unchanged.
 							Dim LKContactViewModel As LKContactViewModel = LKContactViewModelCollection.VMLK.
-								Where(Function(X) X.ContactID = ContactID).FirstOrDefault
+								Where(Function(X) X.ID = ContactID).FirstOrDefault
 							If LKContactViewModel IsNot Nothing Then
 								' The whole lookup model is replaced, so every shown field
 								' picks up the saved values.

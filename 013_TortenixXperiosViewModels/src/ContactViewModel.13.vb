@@ -112,10 +112,10 @@ Partial Public Class ContactViewModel
                 XperiosViewModel.MergeToolbars(ToolBarItems, PupilActivityViewModelCollection.DefinePupilActivityMenuToolBar(ServiceTypeModel.ServiceTypeCategorySetEnum.Lessons, False))
 
             End If
-            Return Await msb()
+            Return Await MyBase.InitialiseDataloadAsync()
         End If
         ' Contacts that are not complex skip every load above and come straight here.
-        Return Await msb()
+        Return Await MyBase.InitialiseDataloadAsync()
     End Function
 
 End Class

@@ -137,10 +137,10 @@ Partial Public Class ContactViewModel
                 If TypeOf (XperiosViewModel.ConsoleViewModel.DisplayContainerViewModel.LKViewModelCollection) Is LKContactViewModelCollection Then clklvm = CType(XperiosViewModel.ConsoleViewModel.DisplayContainerViewModel.LKViewModelCollection, LKContactViewModelCollection)
                 If clklvm IsNot Nothing Then
                     For Each objid As Guid In mergerslt.ObjectList
-                        ' Rows whose CONTACTNEW matches an ID returned by the merge are
+                        ' Rows whose ID matches an ID returned by the merge are
                         ' removed from the displayed contact lookup list. This is done only
                         ' when that list is a contact lookup collection.
-                        Dim clk As LKContactViewModel = clklvm.VMLK.Where(Function(x) x.Model.CONTACTNEW = objid).FirstOrDefault
+                        Dim clk As LKContactViewModel = clklvm.VMLK.Where(Function(x) x.ID = objid).FirstOrDefault
                         If clk IsNot Nothing Then clklvm.VMLK.Remove(clk)
                     Next
                 End If

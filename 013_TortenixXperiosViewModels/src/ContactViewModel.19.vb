@@ -254,12 +254,12 @@ Partial Public Class ContactViewModel
                 If Individual Then
                   ' Duplicate check for an individual: the selected organisation must not
                   ' already be a parent in the list. Organisations check the child side instead.
-                  If ContactAssociationViewModelCollection.VmFilteredList.Any(Function(f) f.ParentContactID = LKViewModelCollection.CurrentLKModel.ID) Then
+                  If ContactAssociationViewModelCollection.VmFilteredList.Any(Function(f) f.ContactID = LKContactViewModelCollection.CurrentLKModel.ID) Then
                     DisplayErrorMessage("Add Association", "Association already exists", True)
                     Return New CommandReplyContext(True)
                   End If
                 Else
-                  If ContactAssociationViewModelCollection.VmFilteredList.Any(Function(f) f.ChildContactID = LKViewModelCollection.CurrentLKModel.ID) Then
+                  If ContactAssociationViewModelCollection.VmFilteredList.Any(Function(f) f.ChildContactID = LKContactViewModelCollection.CurrentLKModel.ID) Then
                     DisplayErrorMessage("Add Association", "Association already exists", True)
                     Return New CommandReplyContext(True)
                   End If

@@ -77,7 +77,7 @@ Partial Public Class ContactViewModel
                     ' Association addresses are never primary. They carry only the display
                     ' name, passed as the last name, and are not checked against addresses
                     ' already in the list.
-                    xResult.Add(New ContactEmail(xViewModel.Email, False, "", "", xViewModel.ContactID_DisplayName, xViewModel.ContactID))
+                    xResult.Add(New ContactEmail(xViewModel.Email, False, "", "", xViewModel.ContactID_ContactName, xViewModel.ContactID))
                 End If
             Next
         End If

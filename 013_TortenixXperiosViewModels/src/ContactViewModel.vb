@@ -91,7 +91,7 @@ Partial Public Class ContactViewModel
 
     Private m_ZendevioAccessViewModel As ZendevioAccessViewModel
 
-    Private m_CountryCode_CountryCodeLK As Tortenix.Xperios.Core.Culture.Country
+    Private m_CountryCode_CountryCodeLK As Culture.Country
 
     Private m_ConsentDetails_Expanded As Boolean
 

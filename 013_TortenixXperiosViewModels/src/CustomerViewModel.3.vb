@@ -24,7 +24,7 @@ Partial Public Class CustomerViewModel
         Get
             ' A fixed sample value lets the designer render the field without a loaded record. The
             ' visibility rule then sees a nonzero provider.
-            If IsDesignMode Then Return enumCustomerPaymentProvider.viaBoxOffice
+            If IsDesignMode Then Return DataEnums.PaymentProviderEnum.ZendevioPay
 
             ' The edited item takes precedence over the LK customer view model. The same source
             ' order applies to every field in this region.
@@ -573,7 +573,7 @@ Partial Public Class CustomerViewModel
     Public Property SQLServer As Integer
         Get
             ' The design-time sample is nonzero, so the field shows in the designer in View mode.
-            If IsDesignMode Then Return enumSQLServer.localIPAddress
+            If IsDesignMode Then Return 1
 
             If ItemModel IsNot Nothing Then Return ItemModel.SQLServer
             If LKCustomerViewModel IsNot Nothing Then Return LKCustomerViewModel.GetValue(Of Integer)("SQLServer")

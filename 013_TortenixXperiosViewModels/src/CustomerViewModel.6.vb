@@ -213,7 +213,7 @@ Partial Public Class CustomerViewModel
 
         ' The final step runs only when no error has been set above.
         If SR.Success Then
-            SR = Await dummyFunct()
+            SR = Await MyBase.OKToSaveAsync()
         End If
 
         Return SR

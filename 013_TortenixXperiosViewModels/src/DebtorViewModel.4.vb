@@ -160,9 +160,9 @@ Partial Public Class DebtorViewModel
 
     Public ReadOnly Property Use_DirectDebits As Boolean
         Get
-            ' Direct debit fields apply only when the customer's payment provider is
-            ' DirectDebits_UK.
-            Return CurrentCustomerModel.PaymentProvider = XperiosEnums.CRMPaymentProviderTypeENUM.DirectDebits_UK
+            ' Direct debit fields apply only when the customer's payment provider is the UK
+            ' bank direct debit (ManualDD).
+            Return CurrentCustomerModel.PaymentProvider = DataEnums.PaymentProviderEnum.ManualDD
         End Get
     End Property
 
@@ -346,9 +346,9 @@ Partial Public Class DebtorViewModel
 
             Case "Individual"
                 ' Outside edit mode the field always shows. In edit mode it is hidden once the
-                ' record is Released.
+                ' record has been saved (is no longer new).
                 If ViewMode <> TortenixCoreEnums.ViewModeEnum.EditMode Then Return TortenixCoreEnums.CheckVisibilityEnum.Show
-                Return If(ObjectState = DataEnums.ObjectStateEnum.Released, TortenixCoreEnums.CheckVisibilityEnum.Hide, TortenixCoreEnums.CheckVisibilityEnum.Show)
+                Return If(ObjectState <> DataEnums.ObjectStateEnum.Added, TortenixCoreEnums.CheckVisibilityEnum.Hide, TortenixCoreEnums.CheckVisibilityEnum.Show)
 
             Case "DebtAllowanceNotes"
                 Return If(DebtAllowanceDate_IsChecked = False, Core.TortenixCoreEnums.CheckVisibilityEnum.Show, Core.TortenixCoreEnums.CheckVisibilityEnum.Hide)
@@ -357,8 +357,8 @@ Partial Public Class DebtorViewModel
                 Return If(ContactViewModel.Individual = False, Core.TortenixCoreEnums.CheckVisibilityEnum.Show, Core.TortenixCoreEnums.CheckVisibilityEnum.Hide)
 
             Case "DDStartDate"
-                ' The start date field is hidden whenever the provider is DirectDebits_UK.
-                Return If(XperiosViewModel.CurrentCustomerModel.PaymentProvider = XperiosEnums.CRMPaymentProviderTypeENUM.DirectDebits_UK, TortenixCoreEnums.CheckVisibilityEnum.Hide, TortenixCoreEnums.CheckVisibilityEnum.Show)
+                ' The start date field is hidden whenever the provider is the UK bank direct debit.
+                Return If(XperiosViewModel.CurrentCustomerModel.PaymentProvider = DataEnums.PaymentProviderEnum.ManualDD, TortenixCoreEnums.CheckVisibilityEnum.Hide, TortenixCoreEnums.CheckVisibilityEnum.Show)
 
             Case "InstallmentOption_TermlyInstallments"
                 ' This is hidden for every configured option except "M".

@@ -49,4 +49,5 @@ Partial Public Class GroupMemberViewModel
             End Select
         End Get
 
+    End Property
 End Class

@@ -774,7 +774,6 @@ Partial Public Class GroupMemberViewModel
             End Select
         End Get
     End Property
-    End Property
   ''' <summary>
   ''' This is mapped to tblAudition rather than tblAuditionApplicant, but it is still read through
   ''' the applicant lookup object.

@@ -443,11 +443,11 @@ Partial Public Class GroupMemberViewModel
     End Property
 
     ''' <summary>
-    ''' Loads Booker_BookerLK by property name through the shared lookup loader. The getter below
-    ''' starts this on a background task whenever the held item is missing or does not match Booker.
+    ''' Loads Booker_BookerLK through the member's booker lookup. The getter below starts this on a
+    ''' background task whenever the held item is missing or does not match Booker.
     ''' </summary>
     Public Async Function EnsureBooker_BookerLKLoadedAsync() As Task
-        Await EnsureLookupLoadedAsync(NameOf(Booker_BookerLK))
+        If Booker.HasValue Then Await Booker_LookupAsync()
     End Function
 
     ''' <summary>

@@ -397,12 +397,10 @@ Partial Public Class GroupMemberViewModel
             If Me.ProgressedFrom Is Nothing Then
                 Me.m_ProgressedFrom_GroupMemberLK = Nothing
             Else
-                ' The fetch uses the selected organisation's connection and logged-on user, and
-                ' the record is built as an LKGroupMemberViewModel in this view model's language.
-                Me.m_ProgressedFrom_GroupMemberLK = Await Tortenix.Xperios.Models.LKGroupMemberModel.GetLKAsync(Organisations.SelectedOrg.Connection, Organisations.SelectedOrg.LoggedOnUserID, Me.ProgressedFrom.Value, GetType(LKGroupMemberViewModel), False, Me.Language)
+                ' A failed fetch leaves no cached record.
+                Dim ret = Await New GroupMemberProxy(UseMaster, False).GroupMemberLookupItemAsync(Me.ProgressedFrom.Value)
+                Me.m_ProgressedFrom_GroupMemberLK = If(ret.Success, New LKGroupMemberViewModel With {.LKGroupMemberModel = ret.Model}, Nothing)
             End If
-            ' Records which ID the cached record was loaded for, next to the loaded flag.
-            Me.zz_LKID_ProgressedFrom_GroupMemberLK = Me.ProgressedFrom
             Me.zz_LKLoaded_ProgressedFrom_GroupMemberLK = True
             Me.zz_LK_ProgressedFrom_GroupMemberLK_Loading = False
         End If

@@ -83,9 +83,9 @@ Partial Public Class ProspectusItemViewModelCollection
         ' With no current item, a tab change loads nothing.
         If Not CurrentListViewModel Is Nothing Then
             Select Case NewTabIndex
-                Case ProspectusItemSubPageEnum.Subject
+                Case ProspectusTabIndexEnum.Subjects
                     Await CurrentListViewModel.GetProspectusItemSubjectAsync
-                Case ProspectusItemSubPageEnum.Language
+                Case ProspectusTabIndexEnum.Languages
                     ' Picks the first language entry that differs from the configured language. If
                     ' the collection is Nothing, the whole expression gives Nothing.
                     CurrentListViewModel.CurrentProspectusItemAdditionalLanguageViewModel = CurrentListViewModel.ProspectusItemLanguageViewModelCollection?.VmList.Where(Function(x) x.Language <> CurrentConfiguration.Language).FirstOrDefault

@@ -48,7 +48,7 @@ Partial Public Class ProspectusItemViewModelCollection
             End If
             For Each pm In _Reply.ModelList
                 If ClearList = False Then
-                    If Me.VmList.Any(Function(x) x.LKProspectusItemModel.Equals(pm)) Then Continue For
+                    If Me.VmList.Any(Function(x) x.ProspectusItem = pm.ProspectusItem) Then Continue For
                 End If
                 Dim vm As New ProspectusItemViewModel(Me, True, Nothing, New LKProspectusItemViewModel With {.LKProspectusItemModel = pm})
                 Await vm.InitialiseDataloadAsync()
@@ -66,7 +66,7 @@ Partial Public Class ProspectusItemViewModelCollection
             End If
             For Each pm In _Reply.ModelList
                 If ClearList = False Then
-                    If Me.VmList.Any(Function(x) x.LKProspectusItemModel.Equals(pm)) Then Continue For
+                    If Me.VmList.Any(Function(x) x.ProspectusItem = pm.ProspectusItem) Then Continue For
                 End If
                 Dim vm As New ProspectusItemViewModel(Me, True, Nothing, New LKProspectusItemViewModel With {.LKProspectusItemModel = pm})
                 Await vm.InitialiseDataloadAsync()

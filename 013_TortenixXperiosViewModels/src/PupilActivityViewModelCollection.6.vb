@@ -8,8 +8,6 @@ Partial Public Class PupilActivityViewModelCollection
     Inherits ListBaseViewModelCollection(Of IPupilActivityViewModel)
     Implements IPupilActivityViewModelCollection, IActivityClientViewModel, IExcelViewModel
 
-    Public Property LoadingPupilActivitytList As Boolean
-
     ''' <summary>
     ''' Makes the activity current and the chosen related invoice the ledger's current item.
     ''' </summary>

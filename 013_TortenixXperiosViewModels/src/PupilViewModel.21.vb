@@ -65,6 +65,21 @@ Partial Public Class PupilViewModel
 
     End Function
 
+    Public Async Function EnsureContact2ID_ContactLKLoadedAsync() As Task
+
+        Dim serverReply =
+            Await LKContactViewModelCollection.LoadLKModelAsync(
+            New List(Of Guid)({CType(Model.Contact2ID, Guid)}), "")
+
+        If serverReply.IsServerError Then
+
+        Else
+            Contact2ID_ContactLK = serverReply.Result.ResultListModel.First
+            RaisePropertyChanged("Contact2ID_ContactLK")
+        End If
+
+    End Function
+
     Public Property PupilContactDetails_Expanded As Boolean
         Get
             Return m_PupilContactDetails_Expanded

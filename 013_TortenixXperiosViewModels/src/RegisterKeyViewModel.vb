@@ -788,7 +788,7 @@ Partial Public Class RegisterKeyViewModel
                         Await LKRegisterKeyViewModelCollection.SetCurrentLKViewModelAsync(newVM)
                     Else
                         If LKRegisterKeyViewModelCollection Is Nothing OrElse LKRegisterKeyViewModelCollection.VMLK Is Nothing Then Exit Function
-                        Dim si As LKRegisterKeyViewModel = LKRegisterKeyViewModelCollection.VMLK.Where(AddressOf MatchIDTo_VM_LKRegisterKey).FirstOrDefault
+                        Dim si As LKRegisterKeyViewModel = LKRegisterKeyViewModelCollection.VMLK.Where(Function(x) x.ID = RegisterKey).FirstOrDefault
                         ' A record that is missing from the list is not added here; the method
                         ' just returns.
                         If si Is Nothing Then Exit Function
@@ -801,7 +801,7 @@ Partial Public Class RegisterKeyViewModel
         ElseIf ItemModel.WasDeleted Then
             Dim LKVM As LKRegisterKeyViewModel = Nothing
             If LKRegisterKeyViewModelCollection IsNot Nothing Then
-                LKVM = LKRegisterKeyViewModelCollection.VMLK.Where(AddressOf MatchIDTo_VM_LKRegisterKey).FirstOrDefault
+                LKVM = LKRegisterKeyViewModelCollection.VMLK.Where(Function(x) x.ID = RegisterKey).FirstOrDefault
                 If LKVM IsNot Nothing Then
                     Dim LKModel As LKRegisterKeyModel = LKVM.LKRegisterKeyModel
                     LKRegisterKeyViewModelCollection.VMLK.Remove(LKVM)

@@ -500,6 +500,11 @@ Partial Public Class ReportDisciplineCommentViewModel
 		End Get
 	End Property
 	<VSEditor("tblReportCommentCategory", "CategoryDsc", MaxLength:=30)>
+	Public ReadOnly Property ReportComment_Archive As Boolean
+		Get
+			Return If(ReportComment_ReportCommentLK?.Archive, False)
+		End Get
+	End Property
 	Public ReadOnly Property [ReportComment_CategoryDsc] As String
 		Get
 			If Bootstrapper.IsDesignMode Then Return "(CategoryDsc Value)"

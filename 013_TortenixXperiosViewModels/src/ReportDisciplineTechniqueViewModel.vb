@@ -921,6 +921,15 @@ End Function
     End Property
 
     ''' <summary>
+    ''' Whether the linked technique is archived; False when no lookup entry matches.
+    ''' </summary>
+    Public ReadOnly Property ReportTechnique_Archive As Boolean
+        Get
+            Return If(Me.ReportTechnique_ReportTechniqueLK?.Archive, False)
+        End Get
+    End Property
+
+    ''' <summary>
     ''' TechniqueDsc
     ''' </summary>
     <VSEditor("tblReportTechnique", "TechniqueDsc", MaxLength:=100)>

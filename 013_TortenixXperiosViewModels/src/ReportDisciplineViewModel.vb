@@ -781,7 +781,7 @@ Public Class ReportDisciplineViewModel
             Dim ReportDisciplineTechniqueViewModel = ReportDisciplineViewModel.AddReportDisciplineTechnique
 
             'When we add it we need to ensure that the LKViewModel is set to prevent it from undoing the selection
-            ReportDisciplineTechniqueViewModel.SetReportTechniqueLKViewModel(LKReportTechniqueViewModel)
+            ReportDisciplineTechniqueViewModel.ReportTechnique_ReportTechniqueLK = LKReportTechniqueViewModel
 
         Else
             '3) If removed the delete the DisciplineTechnique Record
@@ -798,11 +798,8 @@ Public Class ReportDisciplineViewModel
             ' current first.
             ReportDisciplineViewModel.ReportDisciplineTechniqueViewModelCollection.CurrentListViewModel = ReportDisciplineTechniqueViewModel
 
-            ' When RemoveCurrentRecord returns False, the link row and the collection are left as
-            ' they are.
-            If Me.ReportDisciplineTechniqueViewModelCollection.RemoveCurrentRecord(True) = False Then
-                Exit Function
-            End If
+            ' The link row is marked deleted and stays current.
+            ReportDisciplineTechniqueViewModel.ItemModelBase.MarkAllAsDeleted()
 
             If ReportDisciplineViewModel.ReportDisciplineTechniqueViewModelCollection.CurrentListViewModel Is Nothing Then
                 ReportDisciplineViewModel.ReportDisciplineTechniqueViewModelCollection.VmList.Remove(CType(ReportDisciplineViewModel.ReportDisciplineTechniqueViewModelCollection.CurrentListViewModel, ReportDisciplineTechniqueViewModel))
@@ -824,7 +821,7 @@ Public Class ReportDisciplineViewModel
             Dim ReportDisciplineCommentViewModel = ReportDisciplineViewModel.AddReportDisciplineComment
 
             'When we add it we need to ensure that the LKViewModel is set to prevent it from undoing the selection
-            ReportDisciplineCommentViewModel.SetReportCommentLKViewModel(LKReportCommentViewModel)
+            ReportDisciplineCommentViewModel.ReportComment_ReportCommentLK = LKReportCommentViewModel
 
         Else
             '3) If removed the delete the DisciplineComment Record
@@ -838,9 +835,7 @@ Public Class ReportDisciplineViewModel
 
             ReportDisciplineViewModel.ReportDisciplineCommentViewModelCollection.CurrentListViewModel = ReportDisciplineCommentViewModel
 
-            If Me.ReportDisciplineCommentViewModelCollection.RemoveCurrentRecord(True) = False Then
-                Exit Function
-            End If
+            ReportDisciplineCommentViewModel.ItemModelBase.MarkAllAsDeleted()
 
             ' The row that was current is taken out of VmList. The last remaining row then becomes
             ' current, or Nothing when the list is empty.

@@ -1647,7 +1647,8 @@ Public Async Function EnsureReportPupil_ReportPupilLKLoadedAsync() As Task
 If ReportPupil_ReportPupilLK IsNot Nothing Then
 Return
 End If
-Dim replyContext = Await LoadSingleLKAsync(Of Models.LKReportPupilModel)("ReportPupil", ReportPupil)
+Dim replyContext = Await (New ReportPupilProxy(Me.UseMaster)).ReportPupilLookupItemAsync(ReportPupil)
+If replyContext.Success Then ReportPupil_ReportPupilLK = New LKReportPupilViewModel With {.LKReportPupilModel = replyContext.Model}
 End Function
 
 Public Async Function EnsureItemLoadedAsync() As Task(Of ServerReplyContext)

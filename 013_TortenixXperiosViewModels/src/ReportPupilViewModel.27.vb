@@ -10,4 +10,14 @@ Partial Public Class ReportPupilViewModel
     Private Async Function EnsureEventDelegateLookupsLoadedAsync() As Task
         Await Me.EnsureEventDelegate_EventDelegateLKLoadedAsync()
     End Function
+
+    ''' <summary>
+    ''' Reads the lookup of the event delegate. With no event delegate nothing is read; on an
+    ''' unsuccessful reply the previous lookup is kept.
+    ''' </summary>
+    Public Async Function EnsureEventDelegate_EventDelegateLKLoadedAsync() As Task
+        If EventDelegate Is Nothing Then Exit Function
+        Dim Response = Await (New EventDelegateProxy).EventDelegateLookupItemAsync(EventDelegate.Value)
+        If Response.Success = True Then EventDelegate_EventDelegateLK = New LKEventDelegateViewModel With {.LKEventDelegateModel = Response.Model}
+    End Function
 End Class

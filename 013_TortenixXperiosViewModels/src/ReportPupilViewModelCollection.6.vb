@@ -62,7 +62,7 @@ Partial Public Class ReportPupilViewModelCollection
                     Return mSrvCtx
                 End If
 
-                For Each mReportPupil As ReportPupilViewModel In .VmList.Where(Of ReportPupilViewModel)(
+                For Each mReportPupil As ReportPupilViewModel In .VmList.Where(
                     Function(hVM As ReportPupilViewModel) As Boolean
                         Return hVM.ItemModelBase IsNot Nothing AndAlso (CInt(hVM.ItemModelBase.ObjectState) And CInt(ObjectStateAction)) <> 0
                     End Function)
@@ -146,7 +146,7 @@ Partial Public Class ReportPupilViewModelCollection
 
         With Me
 
-            For Each mItmVM In .VmList.Where(Of ReportPupilViewModel)(
+            For Each mItmVM In .VmList.Where(
                   Function(hvm) hvm.ItemModelBase IsNot Nothing AndAlso (CInt(hvm.ItemModelBase.ObjectState) And CInt(ObjectStateAction)) <> 0).ToList
                 With mItmVM
                     .ItemModel.AcceptAllChanges()

@@ -419,6 +419,18 @@ Partial Public Class ReportTechniqueViewModel
         End Get
     End Property
 
+    ''' <summary>
+    ''' The entry of the category lookup list whose ID is ReportTechniqueCategory; setting it sets the key.
+    ''' </summary>
+    Public Property ReportTechniqueCategory_ReportTechniqueCategoryLK As LKReportTechniqueCategoryViewModel
+        Get
+            Return ReportTechniqueCategoryLK?.FirstOrDefault(Function(x) x.ID = ReportTechniqueCategory)
+        End Get
+        Set(value As LKReportTechniqueCategoryViewModel)
+            If value IsNot Nothing Then ReportTechniqueCategory = value.ID
+        End Set
+    End Property
+
 #Region "LK Model Properties"
     <VSEditor("tblReportTechniqueCategory", "CategoryDsc", MaxLength:=30)>
     Public ReadOnly Property ReportTechniqueCategory_CategoryDsc As String
@@ -508,6 +520,19 @@ Partial Public Class ReportTechniqueViewModel
         ' runs after that value is stored. The server request and LoadLinkedTablesAsync therefore
         ' always include the linked report levels.
         IncludeDependantsMask = 1
+    End Sub
+
+    ''' <summary>
+    ''' Ticking a report level adds its link row; unticking marks the linked row deleted.
+    ''' </summary>
+    Private Sub IsSelectedTechniqueLevels(LKReportLevelViewModel As LKReportLevelViewModel, IsSelected As Boolean)
+        Dim LinkedLevel = ReportTechniqueLevelViewModelCollection.VmList.Where(Function(x) x.ReportLevel = LKReportLevelViewModel.ID).FirstOrDefault
+        If IsSelected Then
+            If LinkedLevel Is Nothing Then AddReportTechniqueLevel().ReportLevel = LKReportLevelViewModel.ID
+        ElseIf LinkedLevel IsNot Nothing Then
+            LinkedLevel.ItemModelBase.MarkAllAsDeleted()
+            Modified = True
+        End If
     End Sub
 
     Public Overrides Function AfterGetItemAsync() As Task(Of ServerReplyContext)

@@ -10,7 +10,7 @@ Partial Public Class ResourceAssignmentViewModel
     Public Overloads Async Function UpdateLKDataAsync(ByVal ResourceAssignmentProxy As ResourceAssignmentProxy) As Task
         ' Added or modified is checked before deleted, so an item with both flags set is only
         ' updated, never deleted. If neither flag is set, nothing is sent.
-        If MyBase.ItemModel.WasAddedOrModified Then
+        If Me.ItemModel.WasAddedOrModified Then
             ' The model is built from the current property values of this view model.
             Dim aNewResourceAssignmentModel As ResourceAssignmentModel = New ResourceAssignmentModel With
             {
@@ -25,7 +25,7 @@ Partial Public Class ResourceAssignmentViewModel
             .Notes = Notes
             }
             Await ResourceAssignmentProxy.UpdateResourceAssignmentToSyncAsync(True, aNewResourceAssignmentModel)
-        ElseIf MyBase.ItemModel.WasDeleted Then
+        ElseIf Me.ItemModel.WasDeleted Then
             ' A delete sends only the ResourceAssignment key value, not the full model.
             Await ResourceAssignmentProxy.DeleteResourceAssignmentToSyncAsync(True, Me.ResourceAssignment)
         End If
@@ -83,28 +83,34 @@ Partial Public Class ResourceAssignmentViewModel
 #Region " --- LookupValueEnsure ---"
 
     Public Async Function EnsureContactID_ContactLKLoadedAsync() As Task
-        ' The server is queried only while ContactLK is Nothing. A failed reply is shown to
+        ' The server is queried only while ContactID_ContactLK is Nothing. A failed reply is shown to
         ' the user rather than thrown.
-        If ContactLK Is Nothing Then
-            Dim aReplyContext As ServerLKModelReplyContext(Of LKContactModel) = Await (New ContactProxy(Me.UseMaster)).ContactLookupOnIDAsync(ContactID)
+        If ContactID_ContactLK Is Nothing Then
+            Dim aReplyContext As ServerLKModelReplyContext(Of LKContactModel) = Await (New ContactProxy(Me.UseMaster)).ContactLookupItemAsync(ContactID)
             If Not aReplyContext.Success Then
                 Me.DisplayErrorMessage("Error Loading Contact Lookup", aReplyContext.ErrorContext.ToString, True)
+            Else
+                ContactID_ContactLK = New LKContactViewModel With {.LKContactModel = aReplyContext.Model}
             End If
         End If
     End Function
     Public Async Function EnsureHireID_HireLKLoadedAsync() As Task
-        If HireLK Is Nothing Then
-            Dim aReplyContext As ServerLKModelReplyContext(Of LKHireModel) = Await (New HireProxy(Me.UseMaster)).HireLookupOnIDAsync(HireID)
+        If HireID_HireLK Is Nothing Then
+            Dim aReplyContext As ServerLKModelReplyContext(Of LKHireModel) = Await (New HireProxy(Me.UseMaster)).HireLookupItemAsync(HireID)
             If Not aReplyContext.Success Then
                 Me.DisplayErrorMessage("Error Loading Hire Lookup", aReplyContext.ErrorContext.ToString, True)
+            Else
+                HireID_HireLK = New LKHireViewModel With {.LKHireModel = aReplyContext.Model}
             End If
         End If
     End Function
     Public Async Function EnsureResourceID_ResourceLKLoadedAsync() As Task
-        If ResourceLK Is Nothing Then
-            Dim aReplyContext As ServerLKModelReplyContext(Of LKResourceModel) = Await (New ResourceProxy(Me.UseMaster)).ResourceLookupOnIDAsync(ResourceID)
+        If ResourceID_ResourceLK Is Nothing Then
+            Dim aReplyContext As ServerLKModelReplyContext(Of LKResourceModel) = Await (New ResourceProxy(Me.UseMaster)).ResourceLookupItemAsync(ResourceID)
             If Not aReplyContext.Success Then
                 Me.DisplayErrorMessage("Error Loading Resource Lookup", aReplyContext.ErrorContext.ToString, True)
+            Else
+                ResourceID_ResourceLK = New LKResourceViewModel With {.LKResourceModel = aReplyContext.Model}
             End If
         End If
     End Function

@@ -197,13 +197,13 @@ Public Class SMSManagerViewModel
     Public Overrides Async Function InitialiseDataloadAsync() As Task(Of ServerReplyContext)
 
         SMSPriceViewModelCollection.UseMaster = True
-        Await SMSPriceViewModelCollection.GetListAsync
+        Await SMSPriceViewModelCollection.GetListAsync(0, 10000)
 
         Await GetRemainingTextsAsync()
 
-        Await SMSPurchaseLogViewModelCollection.GetListAsync
+        Await SMSPurchaseLogViewModelCollection.GetListAsync(0, 10000)
 
-        Await SMSPriceViewModelCollection.SetCurrentListItemAsync()
+        Await SMSPriceViewModelCollection.SetCurrentListItemAsync(DataEnums.SetCurrentRecordEnum.First)
 
         ' GetRemainingTextsAsync raised the label before the purchase log was loaded, so it is
         ' raised again now that the log sums correctly.

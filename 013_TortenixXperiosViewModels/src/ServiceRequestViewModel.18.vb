@@ -163,21 +163,28 @@ Partial Public Class ServiceRequestViewModel
     End Function
 
     Public Async Function EnsureBooker_BookerLKLoadedAsync() As Task
-        ' Skipped when a list is already held or when Booker is zero or negative.
-        If BookerLK Is Nothing AndAlso Booker > 0 Then
-            Dim liRes = Await (New BookerProxy(UseMaster)).BookerLookupAsync(Booker)
-
+        ' Skipped when the lookup is already held or when no Booker is set.
+        If Booker_BookerLK Is Nothing AndAlso Booker <> Guid.Empty Then
+            Dim liRes = Await (New BookerProxy(UseMaster)).BookerLookupItemAsync(Booker)
+            If liRes.Success Then Booker_BookerLK = New LKBookerViewModel With {.LKBookerModel = liRes.Model}
         End If
 
     End Function
 
     Public Async Function EnsureDebtor_DebtorLKLoadedAsync() As Task
-        ' Skipped when a list is already held or when Debtor is zero or negative.
-        If DebtorLK Is Nothing AndAlso Debtor > 0 Then
-            Dim liRes = Await (New DebtorProxy(UseMaster)).DebtorLookupAsync(Debtor)
-
+        ' Skipped when the lookup is already held or when no Debtor is set.
+        If Debtor_DebtorLK Is Nothing AndAlso Debtor <> Guid.Empty Then
+            Dim liRes = Await (New DebtorProxy(UseMaster)).DebtorLookupItemAsync(Debtor)
+            If liRes.Success Then Debtor_DebtorLK = New LKDebtorViewModel With {.LKDebtorModel = liRes.Model}
         End If
 
+    End Function
+
+    Public Async Function EnsureResourceID_ResourceLKLoadedAsync() As Task
+        ' Skipped when the lookup is already held or when no resource is set.
+        If ResourceID_ResourceLK IsNot Nothing OrElse ResourceID Is Nothing Then Exit Function
+        Dim liRes = Await (New ResourceProxy(UseMaster)).ResourceLookupItemAsync(ResourceID.Value)
+        If liRes.Success Then ResourceID_ResourceLK = New LKResourceViewModel With {.LKResourceModel = liRes.Model}
     End Function
 
 #End Region

@@ -26,14 +26,14 @@ Partial Public Class ServiceRequestViewModelCollection
 
         'Before Update Code
         '------------------
-        For Each ServiceRequestViewModel As ServiceRequestViewModel In Me.VmList.Where(Function(x) ObjectStateAction = x.ItemModel.GetObjectStateAction)
+        For Each ServiceRequestViewModel As ServiceRequestViewModel In Me.VmList.Where(Function(x) x.ItemModel.IsUpdateRequired(ObjectStateAction))
             ServerReply = Await ServiceRequestViewModel.BeforeUpdateUserCodeAsync
             If ServerReply.Success = False Then Return ServerReply
         Next
 
         'Update modified or deleted Items, Include VmItems where model has been deleted
         '------------------------------------------------------------------------------
-        Dim ServiceRequestModels As List(Of ServiceRequestModel) = (From ServiceRequestViewModel In Me.VmList Where ObjectStateAction = ServiceRequestViewModel.ItemModel.GetObjectStateAction Select ServiceRequestViewModel.ItemModel).ToList
+        Dim ServiceRequestModels As List(Of ServiceRequestModel) = (From ServiceRequestViewModel In Me.VmList Where ServiceRequestViewModel.ItemModel.IsUpdateRequired(ObjectStateAction) Select ServiceRequestViewModel.ItemModel).ToList
         ' When no item matches ObjectStateAction, the server save, lookup refresh, sync
         ' queueing, after-update hooks and progress step are all skipped. The after-process
         ' hooks and change acceptance below still run.
@@ -56,7 +56,7 @@ Partial Public Class ServiceRequestViewModelCollection
 
             'Set Offline Sync'
             '-----------------
-            For Each VmItem In Me.VmList.Where(Function(x) ObjectStateAction = x.ItemModel.GetObjectStateAction)
+            For Each VmItem In Me.VmList.Where(Function(x) x.ItemModel.IsUpdateRequired(ObjectStateAction))
                 ' Only items whose lookup view model has ModifyProperties set are queued for
                 ' offline sync. Added or modified items go as full copies, and deleted items
                 ' go by key only.
@@ -130,7 +130,7 @@ Partial Public Class ServiceRequestViewModelCollection
 
         ' The ToList snapshot is needed because the loop removes items from VmList, and
         ' changing a list while enumerating it directly would throw.
-        For Each ServiceRequestViewModel As ServiceRequestViewModel In Me.VmList.Where(Function(x) ObjectStateAction = x.ItemModel.GetObjectStateAction).ToList
+        For Each ServiceRequestViewModel As ServiceRequestViewModel In Me.VmList.Where(Function(x) x.ItemModel.IsUpdateRequired(ObjectStateAction)).ToList
             ' Items still marked Deleted after their changes are accepted are dropped from the
             ' list.
             ServiceRequestViewModel.ItemModel.AcceptAllChanges()

@@ -45,7 +45,7 @@ Public Class ServiceRequest_SelectWaitingBySchoolViewModelCollection
     Public Async Function GetItemsAsync(ByVal BookerID As Guid, ByVal LanguageCode As String) As Task(Of ServerModelListReplyContext(Of ServiceRequest_SelectWaitingBySchoolModel))
         ' The reply is returned as well so callers can check Success, since a failed load leaves
         ' the list unchanged.
-        Dim ServerReply As ServerModelListReplyContext(Of ServiceRequest_SelectWaitingBySchoolModel) = Await New ServiceRequestProxy(Me.UseMaster, False).SelectWaitingBySchoolAsync(BookerID, LanguageCode)
+        Dim ServerReply As ServerModelListReplyContext(Of ServiceRequest_SelectWaitingBySchoolModel) = Await New ServiceRequestProxy(Me.UseMaster, False).SelectWaitingBySchoolAsync(BookerID)
         Await Me.LoadListAsync(ServerReply)
         Return ServerReply
     End Function

@@ -95,7 +95,7 @@ Partial Public Class ServiceTypeViewModel
         ' Once templates have loaded, later visits to the tab return an empty reply without
         ' reloading them.
         If MessageContentLoaded = True Then Return ret
-        MessageContentManagerViewModel.InitialiseList(MessageContentManagerViewModel.EntityEnum.ServiceType)
+        MessageContentManagerViewModel.InitialiseList("ServiceType")
         ret = Await MessageContentManagerViewModel.InitialiseDataloadAsync
         ' The template list gets this record's ID and category only after the data load has been
         ' awaited.

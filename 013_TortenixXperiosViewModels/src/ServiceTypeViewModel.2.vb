@@ -125,7 +125,7 @@ Partial Public Class ServiceTypeViewModel
                 ' With no users to choose from, only a message is shown and nothing is assigned.
                 ' AssistantManager stays Nothing, so the getter keeps reporting unchecked.
                 If Me.AvailableUserLK.Count = 0 Then
-                    Dispatchers.DisplayMessage("Select " & AssistantManager_Label, "No 'Users' found. Please close this form and define at least one 'User' in order to select this option")
+                    DisplayMessage("Select " & AssistantManager_Label, "No 'Users' found. Please close this form and define at least one 'User' in order to select this option")
                 Else
                     ' Checking the box defaults the selection to the first available user. The
                     ' value is assigned through AssistantManager_UserLK, not through

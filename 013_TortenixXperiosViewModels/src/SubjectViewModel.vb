@@ -1887,7 +1887,7 @@ Partial Public Class SubjectViewModel
                             If LKSubjectViewModelCollection IsNot Nothing Then
                                 If LKSubjectViewModelCollection.VMLK IsNot Nothing Then
 
-                                    Dim lLKViewModel = LKSubjectViewModelCollection.VMLK.Where((Function(x) x.Subject = Me.Subject)).FirstOrDefault()
+                                    Dim lLKViewModel = LKSubjectViewModelCollection.VMLK.Where((Function(x) x.ID = Me.Subject)).FirstOrDefault()
 
                                     If lLKViewModel IsNot Nothing Then
 
@@ -1911,7 +1911,7 @@ Partial Public Class SubjectViewModel
 
             If LKSubjectViewModelCollection IsNot Nothing Then
 
-                lLKViewModel = LKSubjectViewModelCollection.VMLK.Where((Function(x) x.Subject = Me.Subject)).FirstOrDefault()
+                lLKViewModel = LKSubjectViewModelCollection.VMLK.Where((Function(x) x.ID = Me.Subject)).FirstOrDefault()
 
                 Dim lLKModel
                 If lLKViewModel IsNot Nothing Then

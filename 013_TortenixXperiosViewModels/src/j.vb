@@ -194,7 +194,7 @@ Partial Public Class PupilActivityViewModelCollection
 
     End Sub
 
-    Public Property ExtractTables As ObservableCollection(Of ExtractTable) Implements IExcelViewModel.ExtractTables
+    Public Property ExtractTables As ObservableCollection(Of ExtractTable)
         Get
             Return m_ExtractTables
         End Get
@@ -212,7 +212,7 @@ Partial Public Class PupilActivityViewModelCollection
     ''' Every call swaps in a new collection instead of clearing the old one. Bindings see a
     ''' property change, then the four adds on the new instance.
     ''' </summary>
-    Public Sub LoadExcel() Implements IExcelViewModel.LoadExcel
+    Public Sub LoadExcel()
         LoadExtractTables()
         ExtractTables = New ObservableCollection(Of ExtractTable)
         Dim EventTable As New ExtractTable With {.TableName = "tblEvent", .TableDsc = "tblEvent"}

@@ -288,6 +288,18 @@ Partial Public MustInherit Class RecordCardBaseViewModel(Of T As IRecordCardBase
         End Set
     End Property
 
+    Private m_SearchFormText_Visible As Boolean = False
+    Public Property SearchFormText_Visible As Boolean
+        Get
+            Return m_SearchFormText_Visible
+        End Get
+        Set(value As Boolean)
+            If ChangePropertyValue(m_SearchFormText_Visible, value) Then
+                RaisePropertyChanged("SearchFormText_Visible")
+            End If
+        End Set
+    End Property
+
     Public ReadOnly Property TabVisible As Boolean Implements IRecordCardBaseViewModel.TabVisible
         Get
             Return True
