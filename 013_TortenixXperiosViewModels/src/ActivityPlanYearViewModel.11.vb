@@ -88,12 +88,12 @@ Partial Public Class ActivityPlanYearViewModel
               TeacherShortName &= " @ " & DiaryViewModelGroup.AdhocPayment_Formatted
             Else
               If DiaryViewModelGroup.TeacherContract_PrimaryContract = True Then
-                If Not String.IsNullOrEmpty(DiaryViewModelGroup.TeacherContract_DisplayName) Then
-                  TeacherShortName &= " (" & DiaryViewModelGroup.TeacherContract_DisplayName & "*)"
+                If Not String.IsNullOrEmpty(DiaryViewModelGroup.TeacherContract_TeacherContractDsc) Then
+                  TeacherShortName &= " (" & DiaryViewModelGroup.TeacherContract_TeacherContractDsc & "*)"
                 End If
               Else
-                If Not String.IsNullOrEmpty(DiaryViewModelGroup.TeacherContract_DisplayName) Then
-                  TeacherShortName &= " (" & DiaryViewModelGroup.TeacherContract_DisplayName & ")"
+                If Not String.IsNullOrEmpty(DiaryViewModelGroup.TeacherContract_TeacherContractDsc) Then
+                  TeacherShortName &= " (" & DiaryViewModelGroup.TeacherContract_TeacherContractDsc & ")"
                 End If
               End If
             End If
@@ -113,12 +113,12 @@ Partial Public Class ActivityPlanYearViewModel
                   TeacherShortName &= " @ " & ChildTeacherDiary.AdhocPayment_Formatted
                 Else
                   If ChildTeacherDiary.TeacherContract_PrimaryContract = True Then
-                    If Not String.IsNullOrEmpty(ChildTeacherDiary.TeacherContract_DisplayName) Then
-                      TeacherShortName &= " (" & ChildTeacherDiary.TeacherContract_DisplayName & "*)"
+                    If Not String.IsNullOrEmpty(ChildTeacherDiary.TeacherContract_TeacherContractDsc) Then
+                      TeacherShortName &= " (" & ChildTeacherDiary.TeacherContract_TeacherContractDsc & "*)"
                     End If
                   Else
-                    If Not String.IsNullOrEmpty(ChildTeacherDiary.TeacherContract_DisplayName) Then
-                      TeacherShortName &= " (" & ChildTeacherDiary.TeacherContract_DisplayName & ")"
+                    If Not String.IsNullOrEmpty(ChildTeacherDiary.TeacherContract_TeacherContractDsc) Then
+                      TeacherShortName &= " (" & ChildTeacherDiary.TeacherContract_TeacherContractDsc & ")"
                     End If
                   End If
                 End If
@@ -193,7 +193,7 @@ Partial Public Class ActivityPlanYearViewModel
               ' We check the make up here because the make up diary records are not included in the DiaryTermSummary list...
 
               ' Find the matching make up record
-              Dim MatchingMakeUpRecord = (From x In Me.ActivityPlanViewModelCollection.DiaryViewModelCollection.VmFilteredList Where x.MakeUp = True AndAlso x.ActivityPlanYear = Me.ActivityPlanYear AndAlso x.MakeUpDiaryID = DiaryViewModelGroup.ID).FirstOrDefault
+              Dim MatchingMakeUpRecord = (From x In Me.ActivityPlanViewModelCollection.DiaryViewModelCollection.VmFilteredList Where x.MakeUp = True AndAlso x.ActivityPlanYear = Me.ActivityPlanYear AndAlso x.OriginalDiaryID = DiaryViewModelGroup.ID).FirstOrDefault
 
               ' If no matching make-up record is found, no outcome counter is incremented, so
               ' the breakdown totals less than Sessions.

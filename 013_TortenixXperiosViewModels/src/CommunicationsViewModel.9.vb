@@ -16,6 +16,9 @@ Partial Public Class CommunicationsViewModel
         ' The pupil activity list's SMS names: one recipient, or the selected list.
         IndividualSMS = Normal
         GroupSMS = List
+        ' The extract screen's names: the query's contact list, or one recipient.
+        ContactList = List
+        [Single] = Normal
     End Enum
 
 End Class

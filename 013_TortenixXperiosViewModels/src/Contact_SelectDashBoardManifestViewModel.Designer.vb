@@ -124,9 +124,7 @@ Partial Public Class Contact_SelectDashBoardManifestViewModel
             End If
 
             If ItemModel Is Nothing = False Then
-                If ItemModel.Count Is Nothing = False Then
-                    Return ItemModel.Count
-                End If
+                Return ItemModel.Count
             End If
 
             Return Nothing

@@ -319,6 +319,17 @@ Partial Public Class DLAdjustmentViewModelCollection
         RootViewModel.UpdateStages += 1
     End Sub
 
+    ''' <summary>
+    ''' The pending adjustment models go to the server in one proxy call, which accepts their
+    ''' changes once the server succeeds.
+    ''' </summary>
+    Public Overrides Async Function UpdateListAsync(Optional ObjectStateAction As ObjectStateActionEnum = ObjectStateActionEnum.AddAndUpdateChanges) As Task(Of ServerReplyContext)
+        Dim ModelList As New List(Of DLAdjustmentModel)(From x In VmList Where x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.IsUpdateRequired(ObjectStateAction) Select CType(x.ItemModelBase, DLAdjustmentModel))
+        Dim UpdateReply As ServerReplyContext = Await New DataProxy.DLAdjustmentProxy(UseMaster, False).UpdateDLAdjustmentModelListAsync(ModelList)
+        IncrementUpdateStages()
+        Return UpdateReply
+    End Function
+
     Public Async Function GetItemsByDebtorInvoiceTransIDAsync(ByVal Debtor As Guid, ByVal InvoiceTransID As Guid, Optional ByVal ClearList As Boolean = False) As Task(Of Core.ServerModelListReplyContext(Of DLAdjustmentModel))
         ' A new proxy is created on every call and its reply is handed to LoadListAsync. The
         ' same reply object is then returned, so the caller can still inspect it after the

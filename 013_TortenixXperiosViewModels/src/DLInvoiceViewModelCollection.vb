@@ -151,6 +151,17 @@ Public Class DLInvoiceViewModelCollection
   End Sub
 
   ''' <summary>
+  ''' The pending invoice models go to the server in one proxy call, which accepts their changes
+  ''' once the server succeeds.
+  ''' </summary>
+  Public Overrides Async Function UpdateListAsync(Optional ObjectStateAction As ObjectStateActionEnum = ObjectStateActionEnum.AddAndUpdateChanges) As Task(Of ServerReplyContext)
+    Dim ModelList As New List(Of DLInvoiceModel)(From x In VmList Where x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.IsUpdateRequired(ObjectStateAction) Select CType(x.ItemModelBase, DLInvoiceModel))
+    Dim UpdateReply As ServerReplyContext = Await New DLInvoiceProxy(UseMaster).UpdateDLInvoiceModelListAsync(ModelList)
+    IncrementUpdateStages()
+    Return UpdateReply
+  End Function
+
+  ''' <summary>
   ''' No filtering is applied here; every item is returned, ordered by TransDate. The query is
   ''' deferred, so it reflects VmList at the time it is enumerated.
   ''' </summary>

@@ -108,6 +108,17 @@ Public Class DLJournalViewModelCollection
     End If
   End Sub
 
+  ''' <summary>
+  ''' The pending journal models go to the server in one proxy call, which accepts their changes
+  ''' once the server succeeds.
+  ''' </summary>
+  Public Overrides Async Function UpdateListAsync(Optional ObjectStateAction As ObjectStateActionEnum = ObjectStateActionEnum.AddAndUpdateChanges) As Task(Of ServerReplyContext)
+    Dim ModelList As New List(Of DLJournalModel)(From x In VmList Where x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.IsUpdateRequired(ObjectStateAction) Select CType(x.ItemModelBase, DLJournalModel))
+    Dim UpdateReply As ServerReplyContext = Await New DLJournalProxy(UseMaster, False).UpdateDLJournalModelListAsync(ModelList)
+    IncrementUpdateStages()
+    Return UpdateReply
+  End Function
+
 #End Region
 
 #Region " Lookup Lists "

@@ -102,6 +102,17 @@ Public Class DLRefundViewModelCollection
     Me.RootViewModel.UpdateStages += 1
   End Sub
 
+  ''' <summary>
+  ''' The pending refund models go to the server in one proxy call, which accepts their changes
+  ''' once the server succeeds.
+  ''' </summary>
+  Public Overrides Async Function UpdateListAsync(Optional ObjectStateAction As ObjectStateActionEnum = ObjectStateActionEnum.AddAndUpdateChanges) As Task(Of ServerReplyContext)
+    Dim ModelList As New List(Of DLRefundModel)(From x In VmList Where x.ItemModelBase IsNot Nothing AndAlso x.ItemModelBase.IsUpdateRequired(ObjectStateAction) Select CType(x.ItemModelBase, DLRefundModel))
+    Dim UpdateReply As ServerReplyContext = Await New DLRefundProxy(Me.UseMaster, False).UpdateDLRefundModelListAsync(ModelList)
+    IncrementUpdateStages()
+    Return UpdateReply
+  End Function
+
 #End Region 'Update Stages
 
 #Region "LKDLRefundModel"

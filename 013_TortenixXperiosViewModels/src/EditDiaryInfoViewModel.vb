@@ -221,7 +221,7 @@ Public Class EditDiaryInfoViewModel
         Get
             ' TeacherLK must be set before this is read. Archived teachers are left out and
             ' the rest are sorted by name.
-            Return Me.TeacherLK.Where(Function(x) Not x.Archived).OrderBy(Function(x) x.TeacherName).ToList
+            Return Me.TeacherLK.Where(Function(x) Not x.Archive).OrderBy(Function(x) x.DisplayName).ToList
         End Get
     End Property
 
@@ -321,7 +321,7 @@ Public Class EditDiaryInfoViewModel
             If Me.SelectedActivity Is Nothing Then
                 Return Nothing
             ElseIf Me.SelectedActivity.MadeUp Then
-                Return Me.TaskResultLK.Where(Function(x) x.MarkAsMadeup = False).ToList
+                Return Me.TaskResultLK.Where(Function(x) x.MakeupRequired = False).ToList
             ElseIf Me.SelectedActivity.MakeUp Then
                 Return Me.TaskResultLK.Where(Function(x) x.MakeupRequired = True).ToList
             Else
@@ -378,10 +378,10 @@ Public Class EditDiaryInfoViewModel
 
     Public Property TaskResult_IsChecked As Boolean
         Get
-            Return Me.TaskResult.HasValue
+            Return Me.LKTaskResultViewModel IsNot Nothing
         End Get
         Set(value As Boolean)
-            Dim CurrValue As Boolean = Me.TaskResult.HasValue
+            Dim CurrValue As Boolean = Me.LKTaskResultViewModel IsNot Nothing
             If value = False Then
                 ' A made-up session must keep its result, so unchecking is refused and the box
                 ' is redrawn as checked.
@@ -630,7 +630,7 @@ Public Class EditDiaryInfoViewModel
                         ' Each copy is a new, deletable object marked as not yet existing, so
                         ' removing one from the make-up list leaves DiaryTeacherList
                         ' unchanged.
-                        Me.MakeupDiaryTeacherList.Add(New DiaryTeacherViewModel(Me, dt.TeacherID) With
+                        Me.MakeupDiaryTeacherList.Add(New DiaryTeacherViewModel(Me, dt.LKTeacherViewModel?.ID) With
                             {.DiaryID = dt.DiaryID,
                                 .LKTeacherContractViewModel = dt.LKTeacherContractViewModel,
                                 .AdhocPayment = dt.AdhocPayment,

@@ -3578,8 +3578,8 @@ Partial Public Class EventEvidenceViewModel
         Dim ParsedUri As Uri = Nothing
         ' TryCreate does not throw on malformed or Nothing input; it returns False, and AndAlso
         ' then skips the scheme test.
-        Return Uri.TryCreate(Address, UriKind.Absolute, ParsedUri) AndAlso
-               (ParsedUri.Scheme = Uri.UriSchemeHttp OrElse ParsedUri.Scheme = Uri.UriSchemeHttps)
+        Return System.Uri.TryCreate(Address, UriKind.Absolute, ParsedUri) AndAlso
+               (ParsedUri.Scheme = System.Uri.UriSchemeHttp OrElse ParsedUri.Scheme = System.Uri.UriSchemeHttps)
     End Function
     ''' <summary>
     ''' Fetches the record only when no ItemModel is held; an existing model is not refreshed from
@@ -3712,8 +3712,9 @@ Partial Public Class EventEvidenceViewModel
     End Function
     ' Note that all view models have to implement in
     Public Async Function EnsureEventDelegate_EventDelegateLKLoadedAsync() As Task
-        ' Loading is done by EvidenceViewModelHelper, and its reply is not inspected here.
-        Dim LKReply As ServerLKModelReplyContext(Of LKEventDelegateModel) = Await EvidenceViewModelHelper.EnsureEventDelegate_EventDelegateLKLoadedAsync(Me)
+        ' On failure the lookup stays as it was.
+        Dim LKReply As ServerLKModelReplyContext(Of LKEventDelegateModel) = Await (New EventDelegateProxy).EventDelegateLookupItemAsync(EventDelegate)
+        If LKReply.Success = True Then EventDelegate_EventDelegateLK = New LKEventDelegateViewModel With {.LKEventDelegateModel = LKReply.Model}
     End Function
     ''' <summary>
     ''' Once m_URI holds a value, that value is returned for every media type. Until then, items

@@ -129,7 +129,7 @@ Public Class ExamBoardCentreViewModel
                 RaisePropertyChanged(NameOf(ExamBoard))
                 ' Raised as well so bindings on ExamBoard_ExamBoardLK re-read after the key
                 ' changes.
-                RaisePropertyChanged(NameOf(ExamBoard_ExamBoardLK))
+                RaisePropertyChanged("ExamBoard_ExamBoardLK")
             End If
             ItemModel.MarkAsModified()
             If Me.Attached Then ParentCollection.Modified = True

@@ -24,7 +24,7 @@ Public Class ExamBoardViewModel
                 ' item is loaded, and Guid.Empty when neither is.
                 Return ItemModel.ExamBoard
             ElseIf LKExamBoardViewModel IsNot Nothing Then
-                Return LKExamBoardViewModel.GetValue(Of Guid)(NameOf(ItemModel.ID))
+                Return LKExamBoardViewModel.GetValue(Of Guid)(NameOf(ItemModel.ExamBoard))
             Else
                 Return System.Guid.Empty
             End If
@@ -318,7 +318,7 @@ Public Class ExamBoardViewModel
         ' GetItemAsync asks for grades only and the centres branch in LoadLinkedTablesAsync is
         ' skipped.
         IncludeDependantsMask = (
-                                    (EnIncludeDependantsMask.Grades
+                                    (ExamBoardDependantEnum.ExamBoardGradeModel
                                     )
                                 )
     End Sub
@@ -440,14 +440,14 @@ Public Class ExamBoardViewModel
     Protected Overrides Async Function LoadLinkedTablesAsync() As Task(Of ServerReplyContext)
 
         'Load Root Up Parent Items
-        If Me.IncludeDependantsMask And EnIncludeDependantsMask.Grades Then
+        If Me.IncludeDependantsMask And ExamBoardDependantEnum.ExamBoardGradeModel Then
             'Load Exam Board Grades
             Await ExamBoardGradeViewModelCollection.LoadDependantListAsync(ItemModel.ExamBoardGradeModels)
             ExamBoardGradeViewModelCollection.RefreshCollectionList(DataEnums.SetCurrentRecordEnum.CurrentRecord)
         End If
 
         ' Never true after BeforeGetItem, whose mask holds Grades only.
-        If Me.IncludeDependantsMask And EnIncludeDependantsMask.Centres Then
+        If Me.IncludeDependantsMask And ExamBoardDependantEnum.ExamBoardCentreModel Then
             'Load Exam Board Centres
             Await ExamBoardCentreViewModelCollection.LoadDependantListAsync(ItemModel.ExamBoardCentreModels)
             ExamBoardCentreViewModelCollection.RefreshCollectionList(DataEnums.SetCurrentRecordEnum.CurrentRecord)

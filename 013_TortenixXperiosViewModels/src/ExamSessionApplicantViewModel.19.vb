@@ -138,7 +138,10 @@ Partial Public Class ExamSessionApplicantViewModel
         End Set
     End Property
 
-    Public Overrides WriteOnly Property StartDate As Date?
+    Public Overrides Property StartDate As Date?
+        Get
+            Return MyBase.StartDate
+        End Get
         Set(value As Date?)
 
         End Set

@@ -47,7 +47,7 @@ End Function
 #End Region
 
 #Region "Looked Up By (InvoiceTransID_DLInvoiceLK)"
-Public m_InvoiceTransID_DLInvoiceLK As LKInvoiceViewModel
+Public m_InvoiceTransID_DLInvoiceLK As LKDLInvoiceViewModel
 
   Public Async Function LoadInvoiceTransID_DLInvoiceLKAsync() As System.Threading.Tasks.Task
     Await Me.EnsureInvoiceTransID_DLInvoiceLKLoadedAsync()

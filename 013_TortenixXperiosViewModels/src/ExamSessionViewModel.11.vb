@@ -5,7 +5,7 @@ Partial Public Class ExamSessionViewModel
 
     Public Overrides Sub InitialiseViewModel()
 
-        Me.PupilActivityViewModelCollection = New PupilActivityViewModelCollection(Of ExamSessionViewModel)(Me, Me, True) With {.ShowActivityDscInGrid = False, .ShowActivityTypeInGrid = False, .ShowFinanceInGrid = True, .ShowPupilDetailsInGrid = True, .ShowPupil = True, .ShowDebtor = True}
+        Me.PupilActivityViewModelCollection = New PupilActivityViewModelCollection(Me, Me, True) With {.ShowActivityDscInGrid = False, .ShowActivityTypeInGrid = False, .ShowFinanceInGrid = True, .ShowPupilDetailsInGrid = True, .ShowPupil = True, .ShowDebtor = True}
         Me.ContactLedgerViewModelCollection = New ContactLedgerViewModelCollection(Me, Me, False)
         Me.ContactActivityViewModelCollection = New ContactActivityViewModelCollection(Me, Me, False)
         Me.DiaryViewModelCollection = New DiaryViewModelCollection(Me, Me, False)
@@ -82,7 +82,7 @@ Partial Public Class ExamSessionViewModel
 
 
     'Filters
-    Public Overrides Function GetAvailableLK(Of ListType)() As IEnumerable(Of ListType)
+    Public Overrides Function GetAvailableLK(Of ListType As ILKBaseViewModel)() As IEnumerable(Of ListType)
 
         If GetType(ListType) Is GetType(LKServiceTypeViewModel) Then
             If Me.ServiceTypeLK IsNot Nothing Then Return Me.ServiceTypeLK.Where(Function(x) GetType(ListType) Is GetType(LKServiceTypeViewModel))
@@ -125,15 +125,15 @@ Partial Public Class ExamSessionViewModel
 
         Select Case LKName
 
-            Case NameOf(PupilActivityViewModel.TortenixForm)
+            Case "TortenixForm"
                 ' Only examination forms that are not archived are offered; items without the
                 ' interface are dropped.
-                Return (From R In LKList Where TypeOf R Is ILKTortenixFormViewModel AndAlso Not CType(R, ILKTortenixFormViewModel).Archive AndAlso CType(R, ILKTortenixFormViewModel).TortenixFormType = TortenixFormModel.TortenixsFormTypeEnum.Examinations).ToList
+                Return (From R In LKList Where TypeOf R Is ILKTortenixFormViewModel AndAlso Not CType(R, ILKTortenixFormViewModel).Archive AndAlso CType(R, ILKTortenixFormViewModel).TortenixFormType = TortenixFormModel.TortenixFormTypeEnum.ExamApplication).ToList
 
             Case NameOf(PupilActivityViewModel.ServiceType)
                 ' Only examination service types that are not archived are offered; items without
                 ' the interface are dropped.
-                Return (From R In LKList Where TypeOf R Is ILKServiceTypeViewModel AndAlso Not CType(R, ILKServiceTypeViewModel).Archive AndAlso CType(R, ILKServiceTypeViewModel).ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategorySetEnum.Examination).ToList
+                Return (From R In LKList Where TypeOf R Is ILKServiceTypeViewModel AndAlso Not CType(R, ILKServiceTypeViewModel).Archive AndAlso CType(R, ILKServiceTypeViewModel).ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Examinations).ToList
             Case Else
                 Return MyBase.FilterLookup(LKName, LKList)
         End Select

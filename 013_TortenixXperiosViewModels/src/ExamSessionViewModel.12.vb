@@ -43,7 +43,7 @@ Partial Public Class ExamSessionViewModel
         retval = Await ExamSessionSubjectViewModelCollection.UpdateListAsync(ObjectStateActionEnum.ValidateAfterList + ObjectStateActionEnum.UpdateAfterValidate + ObjectStateActionEnum.CommitUpdates)
       End If
       ' This runs whether or not the grade and subject saves succeeded.
-      ExamSessionGradeViewModelCollection.CurrentListViewModel?.RaisePropertyChanged(NameOf(ExamSessionGradeViewModel.ExamBoardGrade_DisplayName))
+      ExamSessionGradeViewModelCollection.CurrentListViewModel?.RaisePropertyChanged(NameOf(ExamSessionGradeViewModel.ExamBoardGrade_ExamBoardGradeDsc))
 
       'Pupil Activities
       retval = Await PupilActivityViewModelCollection.UpdateListAsync(ObjectStateActionEnum.ValidateAfterList)

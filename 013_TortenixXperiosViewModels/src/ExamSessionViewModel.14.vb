@@ -31,8 +31,8 @@ Partial Public Class ExamSessionViewModel
                         ' A lookup collection is used only when the display container holds exam
                         ' sessions. Otherwise it stays Nothing, and only the server sync below
                         ' happens.
-                        If TypeOf (ConsoleViewModel.DisplayContainerViewModel.LKViewModelCollection) Is LKExamSessionViewModelCollection Then
-                            LKExamSessionViewModelCollection = CType(ConsoleViewModel.DisplayContainerViewModel.LKViewModelCollection, LKExamSessionViewModelCollection)
+                        If TypeOf (XperiosViewModel.ConsoleViewModel.DisplayContainerViewModel.LKViewModelCollection) Is LKExamSessionViewModelCollection Then
+                            LKExamSessionViewModelCollection = CType(XperiosViewModel.ConsoleViewModel.DisplayContainerViewModel.LKViewModelCollection, LKExamSessionViewModelCollection)
                         End If
                         Await UpdateLKDataAsync(proxy, LKExamSessionViewModelCollection)
 

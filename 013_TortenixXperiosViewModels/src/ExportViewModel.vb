@@ -1034,8 +1034,8 @@ Public Property QueryID As Guid
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     'User code check
                     If Me.ViewMode = ViewModeEnum.Summary Then
-                        ' The summary hides the field when the type equals NotSet.
-                        If Me.QueryID_QueryType = QueryModel.QueryTypeEnum.NotSet Then
+                        ' The summary hides the field when the type is unset (0).
+                        If Me.QueryID_QueryType = 0 Then
                             Return False
                         Else
                             Return True

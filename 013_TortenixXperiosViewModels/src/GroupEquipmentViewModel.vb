@@ -1742,7 +1742,7 @@ Partial Public Class GroupEquipmentViewModel
             If Bootstrapper.IsDesignMode Then
                 Return 0
             Else
-                ' An Integer holding a GroupModel.EvidenceRequiredOption value. It reads 0 when no
+                ' An Integer holding a GroupModel.EvidenceRequiredEnum value. It reads 0 when no
                 ' group is linked.
                 Return    If(Me.GroupID_GroupLK?.EvidenceRequired, 0)
             End If
@@ -1758,9 +1758,9 @@ Partial Public Class GroupEquipmentViewModel
             Dim sFormattedValue As string = ""
             If UserGetFormattedValue(NameOf(GroupID_EvidenceRequired), sFormattedValue) = False Then
                 Select Case GroupID_EvidenceRequired
-                    Case Models.GroupModel.EvidenceRequiredOption.No
+                    Case Models.GroupModel.EvidenceRequiredEnum.No
                         sFormattedValue = "Not Required"
-                    Case Models.GroupModel.EvidenceRequiredOption.WithApplication
+                    Case Models.GroupModel.EvidenceRequiredEnum.WithApplication
                         sFormattedValue = "With Application"
                     Case Else
                     sFormattedValue = ""
@@ -1792,7 +1792,7 @@ Partial Public Class GroupEquipmentViewModel
                         Dim checkValue as Integer = GroupID_EvidenceRequired 
                         ' In view mode 0 evidence is hidden when the option is No. Any other
                         ' value, including an unknown one, is shown.
-                        If checkValue = Models.GroupModel.EvidenceRequiredOption.No Then
+                        If checkValue = Models.GroupModel.EvidenceRequiredEnum.No Then
                             Return false
                          Else
                             Return true

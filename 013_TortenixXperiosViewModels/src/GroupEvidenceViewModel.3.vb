@@ -60,7 +60,7 @@ Partial Public Class GroupEvidenceViewModel
             If UserGetFormattedValue(NameOf(GroupMemberID_AdditionalInformationXML), _FormattedValue) Then Return _FormattedValue
             ' This is the default rendering, used only when user code does not supply a formatted
             ' value.
-            Return FormatXMLContent(GroupMemberID_AdditionalInformationXML)
+            Return CoreFunctions.FormatXMLContent(GroupMemberID_AdditionalInformationXML)
         End Get
     End Property
 

@@ -629,8 +629,8 @@ If LinkURL <> "" Then
 	Dim linkUri As Uri = Nothing
 	' Only absolute http or https links are launched. Other schemes are skipped,
 	' yet the reply below still reports success.
-	If Uri.TryCreate(LinkURL, UriKind.Absolute, linkUri) AndAlso
-		(linkUri.Scheme = Uri.UriSchemeHttp OrElse linkUri.Scheme = Uri.UriSchemeHttps) Then
+	If System.Uri.TryCreate(LinkURL, UriKind.Absolute, linkUri) AndAlso
+		(linkUri.Scheme = System.Uri.UriSchemeHttp OrElse linkUri.Scheme = System.Uri.UriSchemeHttps) Then
 		Dim cmd As System.Diagnostics.ProcessStartInfo = New System.Diagnostics.ProcessStartInfo(LinkURL)
 		' UseShellExecute must be True on .NET 8 so the URL opens in the default
 		' browser; otherwise Process.Start would try to run it as an executable.

@@ -406,7 +406,7 @@ Partial Public Class GroupMemberTransferViewModel
                 ' These are raised by name on the new record so bound displays re-read after the
                 ' group change.
                 Me.TransferGroupMemberViewModel.RaisePropertyChanged(NameOf(GroupMemberViewModel.ActivityDsc))
-                Me.TransferGroupMemberViewModel.RaisePropertyChanged(NameOf(GroupMemberViewModel.VenueContactID_DisplayName))
+                Me.TransferGroupMemberViewModel.RaisePropertyChanged(NameOf(GroupMemberViewModel.VenueName))
 
                 Me.ShowGroupSelect = False
                 Me.ToolbarCoordinator.RefreshToolbarOnce()
@@ -425,6 +425,14 @@ Partial Public Class GroupMemberTransferViewModel
 #End Region
 
 #Region "Methods"
+
+    ''' <summary>
+    ''' Recalculates the transfer membership's fees from its new start date; a failed calculation is shown.
+    ''' </summary>
+    Private Async Sub GetInvoiceDetails()
+        Dim CalculationReply = Await Me.TransferGroupMemberViewModel.CalculateValuesAsync(Me.TransferGroupMemberViewModel.CalculationAcademicYearTerm)
+        If Not CalculationReply.Success Then Me.DisplayErrorMessage("Calculate Group Fees", CalculationReply.ErrorContext.Message)
+    End Sub
 
 
     Private Async Function LKGroupViewModelSelectedAction(LKGroupViewModel As LKGroupViewModel) As Task

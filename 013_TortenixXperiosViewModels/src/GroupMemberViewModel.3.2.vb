@@ -130,7 +130,7 @@ Partial Public Class GroupMemberViewModel
             If Bootstrapper.IsDesignMode Then
                 Return False
             Else
-                Return AcademicYear_AcademicYearLK?.OpenPupilProgression
+                Return AcademicYear_AcademicYearLK?.OpenProgression
             End If
         End Get
     End Property

@@ -295,7 +295,7 @@ Partial Public Class GroupMemberViewModel
             Dim str As String = ""
 
             If UserGetFormattedValue("ProgressedFrom_AdditionalInformationXML", str) = False Then
-                str = FormatXMLContent(ProgressedFrom_AdditionalInformationXML)
+                str = CoreFunctions.FormatXMLContent(ProgressedFrom_AdditionalInformationXML)
             End If
             Return str
         End Get

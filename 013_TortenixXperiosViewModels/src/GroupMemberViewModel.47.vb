@@ -145,7 +145,7 @@ Partial Public Class GroupMemberViewModel
     End Function
 
     ''' <summary>
-    ''' Tab 1 loads charges, 2 evidence, 3 the statement and 6 the journal. The loads run without
+    ''' Tab 2 loads evidence and 6 the journal. The loads run without
     ''' being awaited, so the toolbar refresh below happens before they finish.
     ''' </summary>
     Public Overrides Sub TabIndexChanged(NewTabIndex As Integer)
@@ -153,16 +153,6 @@ Partial Public Class GroupMemberViewModel
             Case 2
                 Task.Run(Async Function()
                              Dim ServerReply = Await Me.LoadLookupGroupEvidenceAsync()
-                         End Function)
-
-            Case 1
-                Task.Run(Async Function()
-                             Dim ServerReply = Await Me.GetAdditionalChargesAsync()
-                         End Function)
-
-            Case 3
-                Task.Run(Async Function()
-                             Dim ServerReply = Await Me.GetPupilStatementAsync()
                          End Function)
 
             ' The journal loads only once, while Contact_ActivityJournalLoaded is false. The

@@ -121,7 +121,7 @@ Partial Class GroupMemberViewModel
       If tmpValue = "" Then
         ' With no user tooltip, this falls back to the language string keyed by the field name
         ' plus "_ToolTip", e.g. "SiblingDiscount_ToolTip".
-        tmpValue = XperiosLanguage.GetLanguageString(NameOf(SiblingDiscount) & "_ToolTip")
+        tmpValue = XperiosLanguage.GetLanguageString(NameOf(SiblingDiscount) & "_ToolTip", "Sibling Discount")
       End If
       Return tmpValue
     End Get
@@ -216,7 +216,7 @@ Partial Class GroupMemberViewModel
       If tmpValue = "" Then
         ' With no user tooltip, this falls back to the language string
         ' "SiblingDiscountType_ToolTip".
-        tmpValue = XperiosLanguage.GetLanguageString(NameOf(SiblingDiscountType) & "_ToolTip")
+        tmpValue = XperiosLanguage.GetLanguageString(NameOf(SiblingDiscountType) & "_ToolTip", "Sibling Discount Type")
       End If
       Return tmpValue
     End Get

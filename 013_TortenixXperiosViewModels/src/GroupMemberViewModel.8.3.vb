@@ -39,7 +39,7 @@ Partial Public Class GroupMemberViewModel
         End Get
     End Property
 
-    <VSEditor(NameOf(Tables.tblGroupMember), NameOf(Subject))>
+    <VSEditor("tblGroupMember", NameOf(Subject))>
     Public Property Subject As Guid?
         Get
             ' Design mode returns an empty Guid, not Nothing, so at design time Subject_IsChecked

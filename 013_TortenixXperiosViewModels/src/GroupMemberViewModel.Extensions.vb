@@ -90,6 +90,15 @@ Partial Public Class GroupMemberViewModel
 
         End Set
     End Property
+    Public ReadOnly Property DiscountCodeAmt_Formatted As String
+        Get
+            Dim formatted As String = ""
+            If Not UserGetFormattedValue(NameOf(DiscountCodeAmt), formatted) Then
+                formatted = String.Format("{0:c}", Me.DiscountCodeAmt)
+            End If
+            Return formatted
+        End Get
+    End Property
     ''' <summary>
     ''' Gets the LabelDsc value for display use in user interface labels.
     ''' </summary>
@@ -146,12 +155,12 @@ Partial Public Class GroupMemberViewModel
 
             Dim iOldV As Guid? = ItemModel.DiscountCodeID
 
-            ' DiscountCodeID_Visible and DiscountCodeID_DiscountCodeIDLK are refreshed only on a
+            ' DiscountCodeID_Visible and DiscountCodeID_DiscountCodeLK are refreshed only on a
             ' real change. DiscountCodeAmt and DiscountDsc are not raised here.
             If ChangePropertyValue(ItemModel.DiscountCodeID, value, NameOf(DiscountCodeID)) = True Then
                 RaisePropertyChanged(NameOf(DiscountCodeID))
                 RaisePropertyChanged(NameOf(DiscountCodeID_Visible))
-                RaisePropertyChanged(NameOf(DiscountCodeID_DiscountCodeIDLK))
+                RaisePropertyChanged(NameOf(DiscountCodeID_DiscountCodeLK))
             End If
 
             ' This runs even when DiscountCodeID was unchanged.

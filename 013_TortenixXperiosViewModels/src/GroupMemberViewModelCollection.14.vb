@@ -71,7 +71,7 @@ Partial Public Class GroupMemberViewModelCollection
       Dim oVmItem As GroupMemberViewModel
       ' Members are matched by GroupMemberID. List members missing from ItemList are kept, not
       ' removed.
-      oVmItem = (From l In Me.VmList Where l.GroupMemberID = oItem.GroupMemberID).FirstOrDefault
+      oVmItem = (From l In Me.VmList Where CType(l, GroupMemberViewModel).GroupMemberID = oItem.GroupMemberID).FirstOrDefault
 
       If oVmItem Is Nothing Then
         oVmItem = New GroupMemberViewModel(Me, True, oItem, Nothing, False)

@@ -39,8 +39,8 @@ Partial Public Class GroupMemberViewModelCollection
 
                 If ClearList = False Then
                     ' This check runs only when appending. A model is skipped if an existing entry
-                    ' has it as either its ID or its SourceID.
-                    If Me.VmList.Any(Function(v) v.ID = Model.ID OrElse v.SourceID = Model.ID) Then Continue For
+                    ' has it as its ID.
+                    If Me.VmList.Any(Function(v) v.ID = Model.ID) Then Continue For
                 End If
 
                 Dim Vm As New GroupMemberViewModel(Me, True, Nothing, New LKGroupMemberViewModel With {.LKGroupMemberModel = Model}, False)
@@ -82,8 +82,8 @@ Partial Public Class GroupMemberViewModelCollection
             For Each Model As LKGroupMemberModel In ProxyReply.ModelList
 
                 If ClearList = False Then
-                    ' Only applied when appending; matches on ID or SourceID.
-                    If Me.VmList.Any(Function(v) v.ID = Model.ID OrElse v.SourceID = Model.ID) Then Continue For
+                    ' Only applied when appending; matches on ID.
+                    If Me.VmList.Any(Function(v) v.ID = Model.ID) Then Continue For
                 End If
 
                 Dim Vm As New GroupMemberViewModel(Me, True, Nothing, New LKGroupMemberViewModel With {.LKGroupMemberModel = Model}, False)
@@ -122,8 +122,8 @@ Partial Public Class GroupMemberViewModelCollection
             For Each Model As LKGroupMemberModel In ProxyReply.ModelList
 
                 If ClearList = False Then
-                    ' Only applied when appending; matches on ID or SourceID.
-                    If Me.VmList.Any(Function(v) v.ID = Model.ID OrElse v.SourceID = Model.ID) Then Continue For
+                    ' Only applied when appending; matches on ID.
+                    If Me.VmList.Any(Function(v) v.ID = Model.ID) Then Continue For
                 End If
 
                 Dim Vm As New GroupMemberViewModel(Me, True, Nothing, New LKGroupMemberViewModel With {.LKGroupMemberModel = Model}, False)
@@ -161,8 +161,8 @@ Partial Public Class GroupMemberViewModelCollection
             For Each Model As LKGroupMemberModel In ProxyReply.ModelList
 
                 If ClearList = False Then
-                    ' Only applied when appending; matches on ID or SourceID.
-                    If Me.VmList.Any(Function(v) v.ID = Model.ID OrElse v.SourceID = Model.ID) Then Continue For
+                    ' Only applied when appending; matches on ID.
+                    If Me.VmList.Any(Function(v) v.ID = Model.ID) Then Continue For
                 End If
 
                 Dim Vm As New GroupMemberViewModel(Me, True, Nothing, New LKGroupMemberViewModel With {.LKGroupMemberModel = Model}, False)

@@ -29,7 +29,7 @@ Partial Public Class GroupMemberViewModelCollection
             For Each Model In Server_Reply.ModelList
 
                 ' There must be no dupes.
-                If Not ClearList AndAlso (From m In Me.VmList Where m.Key = Model.ID).Any Then Continue For
+                If Not ClearList AndAlso (From m In Me.VmList Where m.ID = Model.ID).Any Then Continue For
 
                 Dim NewVM = New GroupMemberViewModel(Me, True, Nothing, New LKGroupMemberViewModel With {.LKGroupMemberModel = Model}, False)
                 ' Each member's data load is awaited before the next one is built, so members are

@@ -143,7 +143,7 @@ Public Class GroupSubjectViewModelCollection
     If Not ServerReply.Success OrElse ServerReply.Model Is Nothing Then Return ServerReply
 
     VmList.Clear()
-    Await (New GroupSubjectViewModel(Me, True, Model:=ServerReply.Model)).InitialiseDataloadAsync
+    Await (New GroupSubjectViewModel(Me, True, ItemModel:=ServerReply.Model)).InitialiseDataloadAsync
     ' Only a standalone collection loads its own lookups; a dependent one reads them from its
     ' parent.
     If Not Me.IsDependancyViewModel Then
@@ -216,7 +216,7 @@ Public Class GroupSubjectViewModelCollection
       VmList.Clear()
     End If
     For Each Model In ServerReply.ModelList
-      Await (New GroupSubjectViewModel(Me, True, Model:=Model)).InitialiseDataloadAsync
+      Await (New GroupSubjectViewModel(Me, True, ItemModel:=Model)).InitialiseDataloadAsync
     Next
 
     RaisePropertyChanged(NameOf(VmList))

@@ -170,14 +170,14 @@ Public Class GroupWB : Inherits ImportModelBase
         Dim oReply As ServerLKModelListReplyContext(Of LKSchoolModel) = Await oSchoolProxy.SchoolLookupByDFENumberAsync(SchoolDFE)
         ' A failed request is reported at error level and fails the row.
         If Not oReply.Success Then
-            ErrorAction.Invoke(SmartLogLevels.Error, XperiosLanguage.GetLanguageString("ValidationFailed_Label", "Validation failed") & " " & oReply.ErrorContext.Message)
+            ErrorAction.Invoke(1, XperiosLanguage.GetLanguageString("ValidationFailed_Label", "Validation failed") & " " & oReply.ErrorContext.Message)
             Return False
         End If
 
         ' No matching school is logged as a warning but still fails validation. With several
         ' matches the first is used.
         If oReply.ModelList.Count = 0 Then
-            ErrorAction.Invoke(SmartLogLevels.Warning, XperiosLanguage.GetLanguageString("SchoolRefNotFound_Label", "Record not found for Pupil School Ref") & " " & Me.SchoolDFENumber)
+            ErrorAction.Invoke(0, XperiosLanguage.GetLanguageString("SchoolRefNotFound_Label", "Record not found for Pupil School Ref") & " " & Me.SchoolDFENumber)
             Return False
         End If
 
@@ -580,7 +580,7 @@ SkipDFE:
                     ' the session's academic year.
                     If Me.InvoiceTransID = Guid.Empty Then
                         Me.InvoiceTransID = Guid.NewGuid
-                        Dim oNew As New ImportInvoice With {.TransID = Me.InvoiceTransID, .InvoiceHeading = "Annual Fees", .AcademicYear = Parent.AcademicYearViewModel.AcademicYear, .Debtor = Me.ParentID, .InvoiceType = InvoiceTypes.DirectInvoice, .Status = "N", .TransDate = CoreFunctions.AcademicYearStarts(Parent.AcademicYearViewModel.AcademicYearNo, XperiosViewModel.CurrentConfiguration.StartAcademicYearMonth)}
+                        Dim oNew As New ImportInvoice With {.TransID = Me.InvoiceTransID, .InvoiceHeading = "Annual Fees", .AcademicYear = Parent.AcademicYearViewModel.AcademicYear, .Debtor = Me.ParentID, .InvoiceType = DLInvoiceModel.InvoiceTypeEnum.YearlyInvoice, .Status = "N", .TransDate = CoreFunctions.AcademicYearStarts(Parent.AcademicYearViewModel.AcademicYearNo, XperiosViewModel.CurrentConfiguration.StartAcademicYearMonth)}
                         lstInvoice.Add(oNew)
                     End If
                 Catch ex As Exception

@@ -1234,7 +1234,7 @@ Partial Public Class Group_ProgressGroupMembersViewModel
 
             If ItemModel IsNot Nothing Then
                 ' The flag is read from the model.
-                Return ItemModel.ProgressPupilsDiscountsReApply
+                Return ItemModel.ProgressActivitiesDiscountsReApply
             End If
 
             ' With no model the flag reads False, which cannot be told apart from a stored False.
@@ -1248,9 +1248,9 @@ Partial Public Class Group_ProgressGroupMembersViewModel
                 Exit Property
             End If
 
-            Dim origValue As Boolean = ItemModel.ProgressPupilsDiscountsReApply
+            Dim origValue As Boolean = ItemModel.ProgressActivitiesDiscountsReApply
 
-            If ChangePropertyValue(ItemModel.ProgressPupilsDiscountsReApply, value, "ProgressPupilsDiscountsReApply") Then RaisePropertyChanged("ProgressPupilsDiscountsReApply")
+            If ChangePropertyValue(ItemModel.ProgressActivitiesDiscountsReApply, value, "ProgressPupilsDiscountsReApply") Then RaisePropertyChanged("ProgressPupilsDiscountsReApply")
 
             ItemModel.MarkAsModified()
 

@@ -48,7 +48,7 @@ Public Class LKDLReceiptViewModelCollection
   End Sub
 
   Public Overrides Sub RefreshModifiedItem(ID As Guid)
-    Dim vmItem As LKDLReceiptViewModel = VMLK.Where(Function(x) x.LKDLReceiptModel.LKDLReceiptID = ID).FirstOrDefault
+    Dim vmItem As LKDLReceiptViewModel = VMLK.Where(Function(x) x.LKDLReceiptModel.ID = ID).FirstOrDefault
     If vmItem IsNot Nothing Then vmItem.LookupChanged("")
   End Sub
 

@@ -16,7 +16,7 @@ Partial Public Class ParameterPortalViewModel
 
     Public Overrides Async Function ProcessCommandAsync(Param As Object) As Task(Of CommandReplyContext)
         Dim Command As String = CStr(Param)
-        Return Await ProcessPortalCommandAsync(Param)
+        Return Await MyBase.ProcessCommandAsync(Param)
     End Function
 
     ''' <summary>

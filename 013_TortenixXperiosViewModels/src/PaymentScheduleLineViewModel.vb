@@ -267,8 +267,8 @@ Partial Public Class PaymentScheduleLineViewModel
         Dim PaymentScheduleProxy = New PaymentScheduleProxy()
         ' On failure the previous lookup is kept and no error is shown. The PaymentSchedule_*
         ' properties then return Nothing or False if no lookup was ever set.
-        Dim Response = Await PaymentScheduleProxy.GetLookupPaymentScheduleAsync(PaymentSchedule)
-        If Response.Success = True Then PaymentSchedule_PaymentScheduleLK = Response.Model
+        Dim Response = Await PaymentScheduleProxy.PaymentScheduleLookupItemAsync(PaymentSchedule)
+        If Response.Success = True Then PaymentSchedule_PaymentScheduleLK = New LKPaymentScheduleViewModel With {.LKPaymentScheduleModel = Response.Model}
     End Function
 
     Public Async Function GetCardTransactionViewModelAsync() As Task
@@ -311,9 +311,9 @@ Partial Public Class PaymentScheduleLineViewModel
             If Response.Success Then
                 ' The shared journal list can hold entries for other lines, so LinkID is checked
                 ' again. Each item is the newest by DateStamp, or Nothing if there is none.
-                NoticeContactActivityItem = ParentCollection.Contact_ActivityJournalViewModelCollection.VmList.Where(Function(x) x.LinkType = LinkTypes.PaymentScheduleLineNotice AndAlso (x.LinkID = PaymentScheduleLine)).OrderByDescending(Function(x) x.DateStamp).FirstOrDefault()
-                FailContactActivityItem = ParentCollection.Contact_ActivityJournalViewModelCollection.VmList.Where(Function(x) x.LinkType = LinkTypes.PaymentScheduleLineFail AndAlso (x.LinkID = PaymentScheduleLine)).OrderByDescending(Function(x) x.DateStamp).FirstOrDefault()
-                SuccessContactActivityItem = ParentCollection.Contact_ActivityJournalViewModelCollection.VmList.Where(Function(x) x.LinkType = LinkTypes.PaymentScheduleLineSuccess AndAlso (x.LinkID = PaymentScheduleLine)).OrderByDescending(Function(x) x.DateStamp).FirstOrDefault()
+                NoticeContactActivityItem = ParentCollection.Contact_ActivityJournalViewModelCollection.VmList.Where(Function(x) x.LinkType = CommunicationInfoModel.CommunicationLinkTypeEnum.RequestSchedulePayment AndAlso (x.LinkID = PaymentScheduleLine)).OrderByDescending(Function(x) x.DateStamp).FirstOrDefault()
+                FailContactActivityItem = ParentCollection.Contact_ActivityJournalViewModelCollection.VmList.Where(Function(x) x.LinkType = CommunicationInfoModel.CommunicationLinkTypeEnum.PaymentScheduleFailure AndAlso (x.LinkID = PaymentScheduleLine)).OrderByDescending(Function(x) x.DateStamp).FirstOrDefault()
+                SuccessContactActivityItem = ParentCollection.Contact_ActivityJournalViewModelCollection.VmList.Where(Function(x) x.LinkType = CommunicationInfoModel.CommunicationLinkTypeEnum.PaymentScheduleSuccess AndAlso (x.LinkID = PaymentScheduleLine)).OrderByDescending(Function(x) x.DateStamp).FirstOrDefault()
             End If
 
             ' Set even when the journal load failed, so later calls do not retry and the three

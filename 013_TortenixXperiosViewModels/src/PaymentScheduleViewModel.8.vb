@@ -122,9 +122,9 @@ Partial Public Class PaymentScheduleViewModel
         If Debtor_DebtorLK Is Nothing Then
 
             Dim _DebtorProxy As New DebtorProxy(Me.UseMaster, False)
-            Dim _LKReplyContext As ServerLKModelReplyContext(Of LKDebtorModel) = Await _DebtorProxy.GetLKDebtorByIDAsync(Debtor)
+            Dim _LKReplyContext As ServerLKModelReplyContext(Of LKDebtorModel) = Await _DebtorProxy.DebtorLookupItemAsync(Debtor)
             If _LKReplyContext.Success = True Then
-                Debtor_DebtorLK = New LKDebtorViewModel(InjectionArgs, _LKReplyContext.LKModel)
+                Debtor_DebtorLK = New LKDebtorViewModel With {.LKDebtorModel = _LKReplyContext.Model}
             End If
 
         End If

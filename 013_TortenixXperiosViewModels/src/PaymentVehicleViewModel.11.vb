@@ -269,12 +269,13 @@ Partial Public Class PaymentVehicleViewModel
     End Property
 
     Public Async Function EnsurePaymentSchedule_PaymentScheduleLKLoadedAsync() As Task
-        ' Without an item there is no PaymentSchedule_ID to look the schedule up by, so nothing is
-        ' requested.
-        If ItemModel Is Nothing Then Return
+        ' Without an item or a schedule ID there is nothing to look the schedule up by, so nothing
+        ' is requested.
+        If ItemModel Is Nothing OrElse ItemModel.PaymentSchedule Is Nothing Then Return
         Dim Reply As Tortenix.Xperios.Core.ServerLKModelReplyContext(Of Tortenix.Xperios.Models.LKPaymentScheduleModel)
-        Dim LKProxy As Tortenix.Xperios.DataProxy.LKPaymentScheduleProxy = New Tortenix.Xperios.DataProxy.LKPaymentScheduleProxy(UseMaster, False)
-        Reply = Await LKProxy.GetLKPaymentScheduleModelAsync(New Core.Criteria.SimpleCriteria(Of Guid)(ItemModel.PaymentSchedule_ID))
+        Dim LKProxy As Tortenix.Xperios.DataProxy.PaymentScheduleProxy = New Tortenix.Xperios.DataProxy.PaymentScheduleProxy(UseMaster, False)
+        Reply = Await LKProxy.PaymentScheduleLookupItemAsync(ItemModel.PaymentSchedule.Value)
+        If Reply.Success Then PaymentSchedule_PaymentScheduleLK = New LKPaymentScheduleViewModel With {.LKPaymentScheduleModel = Reply.Model}
     End Function
 
     ''' <summary>

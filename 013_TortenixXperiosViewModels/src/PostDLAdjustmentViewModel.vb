@@ -1,6 +1,7 @@
 Partial Public Class PostDLAdjustmentViewModel
 
     Inherits DialogViewModel
+    Dim m_DLAdjustmentViewModel As DLAdjustmentViewModel
     Public Property DLAdjustmentViewModel As DLAdjustmentViewModel
         Get
             Return m_DLAdjustmentViewModel
@@ -16,6 +17,7 @@ Partial Public Class PostDLAdjustmentViewModel
         End Set
     End Property
 
+    Dim m_DLInvoiceLineViewModel As DLInvoiceLineViewModel
     Public Property DLInvoiceLineViewModel As DLInvoiceLineViewModel
         Get
             Return m_DLInvoiceLineViewModel

@@ -216,6 +216,15 @@ Public Class PostTransactionViewModel
         End Set
     End Property
 
+    ''' <summary>
+    ''' The original value of the attached invoice; zero when no invoice is attached.
+    ''' </summary>
+    Public ReadOnly Property InvoiceValue As Decimal
+        Get
+            Return If(DLInvoiceViewModel Is Nothing, 0, DLInvoiceViewModel.TransValue)
+        End Get
+    End Property
+
     Public ReadOnly Property InvoiceValue_Formatted As String
         Get
             Return String.Format("{0:c}", InvoiceValue)
@@ -1249,8 +1258,8 @@ Public Class PostTransactionViewModel
     Public ReadOnly Property ShowAllInvoices_Visible As Boolean
         Get
             ' The switch is only offered when some invoices are left out of
-            ' AllocationInvoiceList because they do not show a line amount.
-            Return ContactLedgerViewModelCollection.InvoiceList.Any(Function(a) Not a.LedgerShowLineAmount)
+            ' AllocationInvoiceList because nothing is outstanding on them.
+            Return ContactLedgerViewModelCollection.InvoiceList.Any(Function(a) CType(a, DLInvoiceViewModel).Outstanding = 0)
         End Get
     End Property
 
@@ -1340,9 +1349,10 @@ Public Class PostTransactionViewModel
     ''' </summary>
     Public ReadOnly Property ReallocateOrgBalanceAmt As Decimal
         Get
-            If AllocateFromContactLedgerViewModel.LinkedDLInvoiceViewModel Is Nothing Then Return 0
+            Dim LinkedDLInvoiceViewModel = CType(AllocateFromContactLedgerViewModel, ContactLedgerViewModel).LinkedDLInvoiceViewModel
+            If LinkedDLInvoiceViewModel Is Nothing Then Return 0
 
-            Dim ReallocateAmount = AllocateFromContactLedgerViewModel.LinkedDLInvoiceViewModel.Outstanding
+            Dim ReallocateAmount = LinkedDLInvoiceViewModel.Outstanding
             If ReallocateAmount < 0 Then
                 'Refund on the invoice, remove the allocaiton from the invoice
                 If AllocateFromContactLedgerViewModel.TransType = TransTypeEnum.Refund AndAlso AllocateFromContactLedgerViewModel.TransValue > 0 Then
@@ -1523,8 +1533,8 @@ Public Class PostTransactionViewModel
 
     Public ReadOnly Property AllocationInvoiceList As IEnumerable(Of IContactLedgerViewModel)
         Get
-            ' Only invoices that show a line amount can be picked as a reallocation target.
-            Return ContactLedgerViewModelCollection.InvoiceList.Where(Function(a) a.LedgerShowLineAmount)
+            ' Only invoices with an amount outstanding can be picked as a reallocation target.
+            Return ContactLedgerViewModelCollection.InvoiceList.Where(Function(a) CType(a, DLInvoiceViewModel).Outstanding <> 0)
 
         End Get
 

@@ -138,7 +138,8 @@ Partial Public Class PupilExamViewModel
     '*
     '************************************************************************************************************************************
     Public Async Function EnsurePupilID_PupilLKLoadedAsync() As Task
-        Dim lRepPupilLK = Await Me.ListLKPupilAsync()
+        Dim lRepPupilLK = Await (New PupilProxy(Me.UseMaster)).PupilLookupItemAsync(PupilID)
+        If lRepPupilLK.Success Then PupilID_PupilLK = New LKPupilViewModel With {.LKPupilModel = lRepPupilLK.Model}
 
     End Function
 

@@ -50,16 +50,15 @@ Partial Public Class PupilViewModel
 
     Public Async Function EnsureContact1ID_ContactLKLoadedAsync() As Task
 
-        ' Looks up only the single contact in Model.Contact1ID.
+        ' Looks up only the single contact in Contact1ID.
         Dim serverReply =
-            Await LKContactViewModelCollection.LoadLKModelAsync(
-            New List(Of Guid)({CType(Model.Contact1ID, Guid)}), "")
+            Await (New ContactProxy(Me.UseMaster)).ContactLookupItemAsync(CType(Contact1ID, Guid))
 
         ' On a server error, Contact1ID_ContactLK keeps its previous value.
-        If serverReply.IsServerError Then
+        If Not serverReply.Success Then
 
         Else
-            Contact1ID_ContactLK = serverReply.Result.ResultListModel.First
+            Contact1ID_ContactLK = New LKContactViewModel With {.LKContactModel = serverReply.Model}
             RaisePropertyChanged("Contact1ID_ContactLK")
         End If
 
@@ -68,13 +67,12 @@ Partial Public Class PupilViewModel
     Public Async Function EnsureContact2ID_ContactLKLoadedAsync() As Task
 
         Dim serverReply =
-            Await LKContactViewModelCollection.LoadLKModelAsync(
-            New List(Of Guid)({CType(Model.Contact2ID, Guid)}), "")
+            Await (New ContactProxy(Me.UseMaster)).ContactLookupItemAsync(CType(Contact2ID, Guid))
 
-        If serverReply.IsServerError Then
+        If Not serverReply.Success Then
 
         Else
-            Contact2ID_ContactLK = serverReply.Result.ResultListModel.First
+            Contact2ID_ContactLK = New LKContactViewModel With {.LKContactModel = serverReply.Model}
             RaisePropertyChanged("Contact2ID_ContactLK")
         End If
 

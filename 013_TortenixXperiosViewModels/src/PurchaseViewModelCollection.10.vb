@@ -6,8 +6,8 @@ Partial Public Class PurchaseViewModelCollection
   ''' replacing it.
   ''' </summary>
   Public Async Function GetItemsByTerm6InvoiceLineIDAsync(ByVal Term6InvoiceLineID As Guid, Optional ByVal ClearList As Boolean = False) As Task(Of Core.ServerModelListReplyContext(Of Models.PurchaseModel))
-    ' A new proxy on each call picks up the current UseMaster and VisibleProperties values.
-    Dim oProxy As DataProxy.PurchaseProxy = New DataProxy.PurchaseProxy(UseMaster, Me.VisibleProperties)
+    ' A new proxy on each call picks up the current UseMaster value.
+    Dim oProxy As DataProxy.PurchaseProxy = New DataProxy.PurchaseProxy(UseMaster, False)
     Dim oResult = Await oProxy.GetPurchaseModelListByTerm6InvoiceLineIDAsync(Term6InvoiceLineID)
 
     Await LoadListAsync(oResult, ClearList)
@@ -19,7 +19,7 @@ Partial Public Class PurchaseViewModelCollection
     Return oResult
   End Function
   Public Async Function GetItemsByAdditionalInformationFormAsync(ByVal AdditionalInformationForm As Guid, Optional ByVal ClearList As Boolean = False) As Task(Of Core.ServerModelListReplyContext(Of Models.PurchaseModel))
-    Dim oProxy As DataProxy.PurchaseProxy = New DataProxy.PurchaseProxy(UseMaster, Me.VisibleProperties)
+    Dim oProxy As DataProxy.PurchaseProxy = New DataProxy.PurchaseProxy(UseMaster, False)
     Dim oResult = Await oProxy.GetPurchaseModelListByAdditionalInformationFormAsync(AdditionalInformationForm)
 
     Await LoadListAsync(oResult, ClearList)
@@ -29,7 +29,7 @@ Partial Public Class PurchaseViewModelCollection
   End Function
 
   Public Async Function GetItemsByPupilIDAsync(ByVal PupilID As Guid, Optional ByVal ClearList As Boolean = False) As Task(Of Core.ServerModelListReplyContext(Of Models.PurchaseModel))
-    Dim oProxy As DataProxy.PurchaseProxy = New DataProxy.PurchaseProxy(UseMaster, Me.VisibleProperties)
+    Dim oProxy As DataProxy.PurchaseProxy = New DataProxy.PurchaseProxy(UseMaster, False)
     Dim oResult = Await oProxy.GetPurchaseModelListByPupilIDAsync(PupilID)
 
     Await LoadListAsync(oResult, ClearList)
@@ -39,7 +39,7 @@ Partial Public Class PurchaseViewModelCollection
   End Function
 
   Public Async Function GetItemsByResourceGroupAsync(ByVal ResourceGroup As Guid, Optional ByVal ClearList As Boolean = False) As Task(Of Core.ServerModelListReplyContext(Of Models.PurchaseModel))
-    Dim oProxy As DataProxy.PurchaseProxy = New DataProxy.PurchaseProxy(UseMaster, Me.VisibleProperties)
+    Dim oProxy As DataProxy.PurchaseProxy = New DataProxy.PurchaseProxy(UseMaster, False)
     Dim oResult = Await oProxy.GetPurchaseModelListByResourceGroupAsync(ResourceGroup)
 
     Await LoadListAsync(oResult, ClearList)

@@ -38,10 +38,7 @@ Partial Public Class PurchaseViewModelCollection
 
         '############################################      
         '### Run the Before Server Process Code for individual items
-        For Each vm In Me.VmList.Where(Function(x) x.Modified = True Or x.ItemModelBase?.IsSynced = False)
-            ' This filter also picks items where IsSynced is False. The update list below
-            ' takes only Modified items, so an item that is only unsynced runs this code but
-            ' is not sent.
+        For Each vm In Me.VmList.Where(Function(x) x.Modified = True)
             ServerReplyContext = Await vm.BeforeUpdateUserCodeAsync()
             If ServerReplyContext.Success = False Then
                 Return ServerReplyContext

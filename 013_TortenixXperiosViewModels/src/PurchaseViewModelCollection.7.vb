@@ -24,7 +24,7 @@ Partial Public Class PurchaseViewModelCollection
             For Each CF As LKPurchaseModel In SRLvc.ModelList
                 'Don't add dupes - unless the list has been cleared...
                 If (ClearList = False) AndAlso
-                   (Me.VmList.Any(Function(E As PurchaseViewModel) Me.CompareIDs(E.Model, CF))) Then Continue For
+                   (Me.VmList.Any(Function(E As PurchaseViewModel) E.PurchaseID = CF.PurchaseID)) Then Continue For
 
                 'Create a new ViewModel and set everything as expected...
                 Dim NewVM As PurchaseViewModel =
@@ -57,7 +57,7 @@ Partial Public Class PurchaseViewModelCollection
             For Each CF As LKPurchaseModel In SRLvc.ModelList
                 'Don't add dupes - unless the list has been cleared...
                 If (ClearList = False) AndAlso
-                   (Me.VmList.Any(Function(E As PurchaseViewModel) Me.CompareIDs(E.Model, CF))) Then Continue For
+                   (Me.VmList.Any(Function(E As PurchaseViewModel) E.PurchaseID = CF.PurchaseID)) Then Continue For
 
                 'Create a new ViewModel and set everything as expected...
                 Dim NewVM As PurchaseViewModel =
@@ -90,7 +90,7 @@ Partial Public Class PurchaseViewModelCollection
             For Each CF As LKPurchaseModel In SRLvc.ModelList
                 'Don't add dupes - unless the list has been cleared...
                 If (ClearList = False) AndAlso
-                   (Me.VmList.Any(Function(E As PurchaseViewModel) Me.CompareIDs(E.Model, CF))) Then Continue For
+                   (Me.VmList.Any(Function(E As PurchaseViewModel) E.PurchaseID = CF.PurchaseID)) Then Continue For
 
                 'Create a new ViewModel and set everything as expected...
                 Dim NewVM As PurchaseViewModel =
@@ -123,7 +123,7 @@ Partial Public Class PurchaseViewModelCollection
             For Each CF As LKPurchaseModel In SRLvc.ModelList
                 'Don't add dupes - unless the list has been cleared...
                 If (ClearList = False) AndAlso
-                   (Me.VmList.Any(Function(E As PurchaseViewModel) Me.CompareIDs(E.Model, CF))) Then Continue For
+                   (Me.VmList.Any(Function(E As PurchaseViewModel) E.PurchaseID = CF.PurchaseID)) Then Continue For
 
                 'Create a new ViewModel and set everything as expected...
                 Dim NewVM As PurchaseViewModel =

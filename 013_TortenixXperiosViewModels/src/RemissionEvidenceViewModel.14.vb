@@ -9,9 +9,10 @@ Partial Public Class RemissionEvidenceViewModel
 
     Public Async Function EnsureTuitionApplicant_TuitionApplicantLKLoadedAsync() As System.Threading.Tasks.Task
 
-        Dim replyContext = Await Me.ParentCollection.GetTuitionApplicant_TuitionApplicantLKAsync()
+        If TuitionApplicant Is Nothing Then Exit Function
+        Dim replyContext = Await (New TuitionApplicantProxy(Me.UseMaster)).TuitionApplicantLookupItemAsync(TuitionApplicant.Value)
         If replyContext IsNot Nothing AndAlso replyContext.Success Then
-
+            TuitionApplicant_TuitionApplicantLK = New LKTuitionApplicantViewModel With {.LKTuitionApplicantModel = replyContext.Model}
         End If
 
     End Function

@@ -778,10 +778,10 @@ Partial Public Class RequestConnectionViewModel
         ' The load runs only when nothing is cached and SchoolID has a value. Without a SchoolID
         ' the lookup stays Nothing and no call is made. Once loaded, the cached lookup is kept as
         ' it is, even if SchoolID later changes.
-        If Me.SchoolID_School_sr Is Nothing AndAlso Me.SchoolID.HasValue Then
-            ' The awaited result is stored whatever it is. If GetLKAsync returns Nothing, the next
-            ' call will try again.
-            Me.SchoolID_School_sr = Await LKSchoolModel.GetLKAsync(Me.SchoolID)
+        If Me.SchoolID_SchoolLK Is Nothing AndAlso Me.SchoolID.HasValue Then
+            ' Only a successful reply is stored, so a failed load is tried again on the next call.
+            Dim Reply = Await (New SchoolProxy(Me.UseMaster)).SchoolLookupItemAsync(Me.SchoolID.Value)
+            If Reply.Success Then Me.SchoolID_SchoolLK = New LKSchoolViewModel With {.LKSchoolModel = Reply.Model}
         End If
     End Function
 

@@ -9,15 +9,6 @@ Partial Public Class RequestConnectionViewModel
 
 #Region "LK ensuring helper methods"
 
-    Public Async Function EnsurePupilID_PupilLKLoadedAsync() As Task
-        ' Skips the server request when the details are already loaded or no pupil is set.
-        If (_PupilID_PupilLKLoaded Is Nothing AndAlso Not _PupilID Is Nothing) Then
-            Dim _PupilID_PupilLKLoadedReply As ServerLKModelReplyContext(Of LKPupilModel) = Await XperiosStatics.LocalXperiosServiceRestClientInstance.LoadLKModelAsync(Of LKPupilModel)(_PupilID, ServerLKModelRequestContext(Of LKPupilModel).ConstructLKModelRequestContext())
-            ' If the reply has no primary model, the field stays Nothing and the next call
-            ' requests again.
-            _PupilID_PupilLKLoaded = _PupilID_PupilLKLoadedReply.PrimaryLKModel
-        End If
-    End Function
 
 #End Region
 

@@ -30,14 +30,14 @@ Partial Public Class RequestConnectionViewModelCollection
         Next
 
         'run any pre-update custom actions on the collection
-        For Each RequestConnectionViewModel In Me.VmList.Where(Function(x) x.ObjectStateActionEnumAny(ObjectStateAction))
+        For Each RequestConnectionViewModel In Me.VmList.Where(Function(x) x.ItemModel.IsUpdateRequired(ObjectStateAction))
             ctx = Await RequestConnectionViewModel.BeforeUpdateUserCodeAsync()
             If Not ctx.Success Then
                 Return ctx
             End If
         Next
 
-        Dim RequestConnectionModelList = Me.VmList.Where(Function(x) x.ObjectStateActionEnumAny(ObjectStateAction)).Select(Function(RequestConnectionViewModel) RequestConnectionViewModel.ItemModel).ToList
+        Dim RequestConnectionModelList = Me.VmList.Where(Function(x) x.ItemModel.IsUpdateRequired(ObjectStateAction)).Select(Function(RequestConnectionViewModel) RequestConnectionViewModel.ItemModel).ToList
         ' When no item matches the filter, the save, lookups, sync, after-update hooks and
         ' progress step are all skipped. The process hooks and change acceptance below still run.
         If RequestConnectionModelList.Count > 0 Then
@@ -62,7 +62,7 @@ Partial Public Class RequestConnectionViewModelCollection
             End If
 
             'run any item updates from various lookups and data sources
-            For Each RequestConnectionViewModel In Me.VmList.Where(Function(x) ObjectStateActionEnumAny(x.ObjectState, ObjectStateAction))
+            For Each RequestConnectionViewModel In Me.VmList.Where(Function(x) x.ItemModel.IsUpdateRequired(ObjectStateAction))
 
                 'if it's a temp Model then ....
                 If RequestConnectionViewModel.LKRequestConnectionViewModel IsNot Nothing AndAlso RequestConnectionViewModel.LKRequestConnectionViewModel.ModifyProperties Then
@@ -157,7 +157,7 @@ Partial Public Class RequestConnectionViewModelCollection
         Next
 
         'need to accept internal item changes after successful updates
-        For Each RequestConnectionViewModel In Me.VmList.Where(Function(x) ObjectStateActionEnumAny(x.ObjectState, ObjectStateAction)).ToList
+        For Each RequestConnectionViewModel In Me.VmList.Where(Function(x) x.ItemModel.IsUpdateRequired(ObjectStateAction)).ToList
             RequestConnectionViewModel.ItemModel.AcceptAllChanges()
 
             ' Deleted items leave the list only after their changes are accepted.

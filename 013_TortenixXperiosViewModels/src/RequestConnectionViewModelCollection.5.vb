@@ -32,7 +32,7 @@ Partial Public Class RequestConnectionViewModelCollection
 					' Only checked when appending: an entry whose Id matches a loaded
 					' connection is skipped, while a cleared load builds one view model per
 					' reply entry, duplicates included.
-					If VmList.Any(Function(J As RequestConnectionViewModel) J.Connection.Id = I.Id) Then Continue For
+					If VmList.Any(Function(J As RequestConnectionViewModel) J.RequestConnectionID = I.ID) Then Continue For
 				End If
 				' Each entry is awaited in turn, so entries load one after another in reply
 				' order.
@@ -59,7 +59,7 @@ Partial Public Class RequestConnectionViewModelCollection
 
 			For Each I As LKRequestConnectionModel In Reply.ModelList
 				If Not ClearList Then
-					If VmList.Any(Function(J As RequestConnectionViewModel) J.Connection.Id = I.Id) Then Continue For
+					If VmList.Any(Function(J As RequestConnectionViewModel) J.RequestConnectionID = I.ID) Then Continue For
 				End If
 				Await (New RequestConnectionViewModel(Me, True, Nothing, New LKRequestConnectionViewModel With {.LKRequestConnectionModel = I}, False)).InitialiseDataloadAsync
 			Next
@@ -83,7 +83,7 @@ Partial Public Class RequestConnectionViewModelCollection
 
 			For Each I As LKRequestConnectionModel In Reply.ModelList
 				If Not ClearList Then
-					If VmList.Any(Function(J As RequestConnectionViewModel) J.Connection.Id = I.Id) Then Continue For
+					If VmList.Any(Function(J As RequestConnectionViewModel) J.RequestConnectionID = I.ID) Then Continue For
 				End If
 				Await (New RequestConnectionViewModel(Me, True, Nothing, New LKRequestConnectionViewModel With {.LKRequestConnectionModel = I}, False)).InitialiseDataloadAsync
 			Next
@@ -107,7 +107,7 @@ Partial Public Class RequestConnectionViewModelCollection
 
 			For Each I As LKRequestConnectionModel In Reply.ModelList
 				If Not ClearList Then
-					If VmList.Any(Function(J As RequestConnectionViewModel) J.Connection.Id = I.Id) Then Continue For
+					If VmList.Any(Function(J As RequestConnectionViewModel) J.RequestConnectionID = I.ID) Then Continue For
 				End If
 				Await (New RequestConnectionViewModel(Me, True, Nothing, New LKRequestConnectionViewModel With {.LKRequestConnectionModel = I}, False)).InitialiseDataloadAsync
 			Next

@@ -41,8 +41,8 @@ Partial Public Class ResourceGroupViewModel
 				' unarchived hourly ("H") rates are kept.
 				Return LKList.Where(Function(x As ILKActivityRateViewModel) x.Archive = False AndAlso x.ActivityRateType = "H").ToList
 			Case "TortenixForm"
-				' Only unarchived forms of the RevWorkflow type are offered.
-				Return LKList.Where(Function(x As ILKTortenixFormViewModel) x.Archive = False AndAlso x.TortenixFormType = TortenixFormTypeEnum.RevWorkflow).ToList
+				' Only unarchived hire application forms are offered.
+				Return LKList.Where(Function(x As ILKTortenixFormViewModel) x.Archive = False AndAlso x.TortenixFormType = TortenixFormTypeEnum.HireApplication).ToList
 			Case Else
 				Return MyBase.FilterLookup(LKName, LKList)
 		End Select

@@ -42,11 +42,11 @@ Partial Public Class ResourceViewModel
         End If
 
         ' Worked out from the in-memory collections after saving, before the record is
-        ' reloaded. It is True only if at least one non-company resource-hire activity exists
+        ' reloaded. It is True only if at least one non-organisation resource-hire activity exists
         ' and some assignment has no DateReturned.
         Dim shouldOpen As Boolean = False
 
-        For Each PupilActivityVM In Me.PupilActivityViewModelCollection.VmList.Where(Function(x) x.IsCompanyServiceType = False)
+        For Each PupilActivityVM In Me.PupilActivityViewModelCollection.VmList.Where(Function(x) x.IsOrganisationResourceHireServiceType = False)
 
             If PupilActivityVM.IsResourceHireServiceType Then
 

@@ -179,7 +179,7 @@ Partial Public Class ResourceViewModel
                                 If LKResourceViewModelCollection.VMLK IsNot Nothing Then
 
                                     ' Retrieve view model
-                                    RLKVM = LKResourceViewModelCollection.VMLK.Where(AddressOf Me.FindLKViewModel).FirstOrDefault
+                                    RLKVM = LKResourceViewModelCollection.VMLK.Where(Function(x) x.ID = ResourceID).FirstOrDefault
                                     ' A modified record with no entry in the lookup list is not
                                     ' added here. Only records flagged as added get a new entry.
                                     If RLKVM IsNot Nothing Then
@@ -209,7 +209,7 @@ Partial Public Class ResourceViewModel
             If LKResourceViewModelCollection IsNot Nothing Then
 
                 ' Find lookup record
-                RcrdRLKJVM = LKResourceViewModelCollection.VMLK.Where(AddressOf Me.FindLKViewModel).FirstOrDefault
+                RcrdRLKJVM = LKResourceViewModelCollection.VMLK.Where(Function(x) x.ID = ResourceID).FirstOrDefault
                 ' After removal the count of the filtered list decides selection: at zero the
                 ' current item is cleared, otherwise selection is reset through
                 ' SetSelectedAsync(-1).

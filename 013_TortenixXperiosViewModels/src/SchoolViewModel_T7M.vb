@@ -777,10 +777,9 @@ Partial Public Class SchoolViewModel
 
     ''' <summary>
     ''' Resets per-item state before an item is fetched, so nothing from the previous record carries
-    ''' over. The dependants mask is set here so the fetch includes the activity parent data.
+    ''' over. The dependants mask is the one the caller passed to GetItemAsync.
     ''' </summary>
     Public Overrides Sub BeforeGetItem()
-        IncludeDependantsMask = IncludeDependantsMasks.ActivityParent
         ' This goes through the ActivityPlanViewModelCollection getter. It therefore relies on
         ' RootViewModel implementing IActivityServiceViewModel, since the getter returns Nothing
         ' otherwise. A fresh empty list means no activity plan counts as loaded for the new item.

@@ -340,15 +340,17 @@ Partial Public Class SignupRequestViewModel
 
     Public Async Function EnsureContactID_ContactLKLoadedAsync() As Task
         ' Returns without loading while the record has unsaved changes or no record is selected.
-        If Modified OrElse Not RecordSelected Then Exit Function
-        Await ContactID_ContactLK.EnsureItemLoadedAsync()
+        If Modified OrElse ItemModel Is Nothing Then Exit Function
+        Dim Response = Await (New ContactProxy(UseMaster)).ContactLookupItemAsync(ContactID)
+        If Response.Success Then ContactID_ContactLK = New LKContactViewModel With {.LKContactModel = Response.Model}
     End Function
 
     Public Async Function EnsureCustomerID_CustomerLKLoadedAsync() As Task
         ' Same guard as for the contact lookup: nothing is loaded while Modified is set or no
         ' record is selected.
-        If Modified OrElse Not RecordSelected Then Exit Function
-        Await CustomerID_CustomerLK.EnsureItemLoadedAsync()
+        If Modified OrElse ItemModel Is Nothing OrElse CustomerID Is Nothing Then Exit Function
+        Dim Response = Await (New CustomerProxy(UseMaster)).CustomerLookupItemAsync(CustomerID.Value)
+        If Response.Success Then CustomerID_CustomerLK = New LKCustomerViewModel With {.LKCustomerModel = Response.Model}
     End Function
 
 #End Region

@@ -42,13 +42,13 @@ Public Class rptEventPupilListViewModel
 
     Private Property EventLK As List(Of LKEventViewModel)
     ''' <summary>
-    ''' Builds a new list on every read that leaves out historic events. It returns Nothing until
+    ''' Builds a new list on every read that leaves out historic (archived) events. It returns Nothing until
     ''' LoadAutoLookups has run, which never happens in design mode.
     ''' </summary>
     Public ReadOnly Property AvailableEventLK() As List(Of LKEventViewModel)
         Get
             If EventLK IsNot Nothing Then
-                Return EventLK.Where(Function(fld) fld.LKHistoric = False).ToList
+                Return EventLK.Where(Function(fld) fld.Archive = False).ToList
             Else
                 Return Nothing
             End If

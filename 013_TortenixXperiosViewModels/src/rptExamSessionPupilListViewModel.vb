@@ -10,13 +10,13 @@ Public Class rptExamSessionPupilListViewModel
     Private Property ExamSessionLK As List(Of LKExamSessionViewModel)
 
     ''' <summary>
-    ''' Returns only active sessions, as a new list on each read. It is Nothing until
+    ''' Returns only active (unarchived) sessions, as a new list on each read. It is Nothing until
     ''' LoadAutoLookups has filled ExamSessionLK.
     ''' </summary>
     Public ReadOnly Property AvailableExamSessionLK As List(Of LKExamSessionViewModel)
         Get
             If ExamSessionLK IsNot Nothing Then
-                Return ExamSessionLK.Where(Function(a) a.IsActive).ToList
+                Return ExamSessionLK.Where(Function(a) Not a.Archive).ToList
 
             Else
                 Return Nothing

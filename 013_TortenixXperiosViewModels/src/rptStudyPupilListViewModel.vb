@@ -37,7 +37,7 @@ Public Class rptStudyPupilListViewModel
     Public ReadOnly Property AvailableStudyLK As List(Of LKStudyViewModel)
         Get
             If StudyLK IsNot Nothing Then
-                Return StudyLK.Where(Function(item) item.OpeningDate >= FromDate Or item.EndDate <= ToDate).ToList
+                Return StudyLK.Where(Function(item) item.StartDate >= FromDate Or item.EndDate <= ToDate).ToList
             Else
                 Return Nothing
             End If

@@ -521,6 +521,10 @@ Public Class DataEnums
         xperiosstorage = XperiosAccount
         XperiosData = XperiosAccount
         Document = CustomerPrivateAccount
+        ' Event evidence attachments are the customer's own documents.
+        Attachments = CustomerPrivateAccount
+        ' Group evidence attachments likewise.
+        Evidence = CustomerPrivateAccount
         ' The system manager, portal parameters and remission evidence name the program's account
         ' (Production, API, Xperios, its media and portal content); public images go to the
         ' customer's public account.

@@ -22,7 +22,7 @@ Public Class Group_ProgressGroupMembersModel
     <DataMember()> Property DebtorEmail As String
     <DataMember()> Property Remission As Guid?
     <DataMember()> Property Subsidy As Guid?
-    <DataMember()> Property PupilSchoolYear As Integer
+    <DataMember()> Property PupilSchoolYear As Integer?
 
     <DataMember()> Property BusinessName As String
     <DataMember()> Property BusinessTelNo As String

@@ -21,6 +21,8 @@ Public Class LedgerCodeModel
         <System.ComponentModel.Description("Income")> Income = 60
         ' The resource screen's name for the ledger codes of resources, which are assets.
         Resource = Asset
+        ' A ledger code whose type is not set; the exam session card hides it in Normal mode.
+        NotSpecified = 0
 
     End Enum
 

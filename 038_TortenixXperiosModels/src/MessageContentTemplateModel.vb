@@ -548,6 +548,8 @@ Public Class MessageContentTemplateModel
         Communications = Generic
         MessageContentUI = Generic
         TextContent = Generic
+        ' The extract screen's email templates for its mailing queries.
+        Email = Generic
         UserInvitation = UserInvite
         ZendevioInvitationTemplate = IndividualInvite
         PaymentScheduleDisabled = ScheduledPaymentAmended

@@ -113,6 +113,8 @@ Public Class ServiceTypeModel
         StudyPeriod = Study
         ' The activity plan's names.
         Group = GroupMembership
+        ' The group member history's name (its items are group members).
+        OutOfSchoolActivity = GroupMembership
         Exam = ExamsSessions
         Assessment = ExamsSessions
         Scheduledpurchase = ScheduledPurchases
@@ -150,6 +152,7 @@ Public Class ServiceTypeModel
         Curriculum = SchoolDirectTuition
         StandardRate = CentreDirectTuition
         Examinations = ExamsSessions
+        ExamSessionApplicantType = ExamsSessions
         SchoolBilledHours = SchoolDirectTuition
         Venue = PupilResourceHire
         ResourceBus = PupilResourceHire
@@ -236,6 +239,9 @@ Public Class ServiceTypeModel
         Lessons = TuitionApplicantServiceTypeCategory
         Contact = TuitionApplicantServiceTypeCategory
         AuditionApplicant = AuditionServiceTypeCategory
+        ' The event and exam session cards' names.
+        [Event] = EventServiceTypeCategory
+        Examination = ExamSessionServiceCategoryType
     End Enum
 
     ''' <summary>

@@ -65,4 +65,17 @@ Partial Public Class HireProxy
         Return Await Me.GetModelAsync(Of HireModel)("Hire", lvGetData).ConfigureAwait(False)
     End Function
 
+    ''' <summary>
+    ''' The server's fee calculation for a hire: one model per term. StartDate uses the same UTC millisecond
+    ''' format as TuitionApplicantProxy.FeeCalculationAsync.
+    ''' </summary>
+    Public Async Function FeeCalculationAsync(AcademicYear As Guid, AcademicYearTerm As Guid, StartDate As Date, ActivityRate As Guid,
+                                              Subsidy As Guid, Remission As Guid, DiscountCodeID As Guid, Debtor As Guid, PupilID As Guid,
+                                              HireID As Guid, VATCode As Guid, ServiceType As Guid) As Task(Of ServerModelListReplyContext(Of Hire_FeeCalculationModel))
+        Dim QueryString As String = String.Format("AcademicYear={0}&AcademicYearTerm={1}&StartDate={2}&ActivityRate={3}&Subsidy={4}&Remission={5}&DiscountCodeID={6}&Debtor={7}&PupilID={8}&HireID={9}&VATCode={10}&ServiceType={11}",
+                                        AcademicYear, AcademicYearTerm, StartDate.ToUniversalTime.ToString("yyyy'-'MM'-'dd'T'HH':'mm':'ss'.'fff'Z'"),
+                                        ActivityRate, Subsidy, Remission, DiscountCodeID, Debtor, PupilID, HireID, VATCode, ServiceType)
+        Return Await GetModelListAsync(Of Hire_FeeCalculationModel)("Hire/FeeCalculation", QueryString).ConfigureAwait(False)
+    End Function
+
 End Class

@@ -315,15 +315,15 @@ Public Class AreaViewModel
 
     Public Overrides Async Function GetLookupItem() As Task(Of ServerReplyContext)
 
-        ' A lookup is fetched only when none is set yet, and the first entry of the returned list
+        ' A lookup is fetched only when none is set yet, and the returned area lookup row
         ' becomes the lookup view model.
         If LKViewModel Is Nothing Then
 
-            Using PupilProxy As New Tortenix.DataProxy.PupilProxy()
-                Dim result = Await PupilProxy.PupilLookupByPupilIDAsync(ID, False)
+            Using AreaProxy As New Tortenix.DataProxy.AreaProxy()
+                Dim result = Await AreaProxy.AreaLookupItemAsync(ID, False)
 
                 If result.Success Then
-                    Me.LKViewModel = result.ModelList.Item(0)
+                    Me.LKViewModel = New LKAreaViewModel With {.LKAreaModel = result.Model}
                     Await LoadLookups()
                 End If
 

@@ -1,0 +1,7 @@
+Imports Tortenix.Xperios.Core
+Imports Tortenix.Xperios.Models
+
+Partial Public Class SchoolViewModel
+        IncludeDependantsMask = IncludeDependantsMasks.ActivityParent
+
+End Class
