@@ -37,9 +37,9 @@ Partial Public Class ActivityPlanViewModelCollection
 
     Public Async Function LoadDependantListAsync(ItemList As List(Of ActivityPlanModel)) As Threading.Tasks.Task
         For Each item In ItemList
-            ' Matches on ActivityCode. The first existing view model with that code takes the
+            ' Matches on ActivityPlan. The first existing view model with that plan takes the
             ' supplied model and is reloaded rather than duplicated.
-            Dim ActivityPlanModel As ActivityPlanViewModel = Me.VmList.Where(Function(l) l.ItemModel.ActivityCode = item.ActivityCode).FirstOrDefault
+            Dim ActivityPlanModel As ActivityPlanViewModel = Me.VmList.Where(Function(l) l.ItemModel.ActivityPlan = item.ActivityPlan).FirstOrDefault
             If ActivityPlanModel Is Nothing Then
                 ActivityPlanModel = New ActivityPlanViewModel(Me, True, item, Nothing, False)
             Else

@@ -699,7 +699,7 @@ Partial Public Class ActivityPlanViewModel
             End If
 
             ' With no linked group this yields 0. The visibility check compares that against
-            ' EvidenceRequiredOptions.No.
+            ' GroupModel.EvidenceRequiredEnum.No.
             Return If(GroupID_GroupLK?.EvidenceRequired, 0)
         End Get
     End Property
@@ -716,9 +716,9 @@ Partial Public Class ActivityPlanViewModel
                 ' string. The user hook runs first, and when it returns True its value is used
                 ' even if empty.
                 Select Case GroupID_EvidenceRequired
-                    Case EvidenceRequiredOptions.No
+                    Case GroupModel.EvidenceRequiredEnum.No
                         value = "Not Required"
-                    Case EvidenceRequiredOptions.WithApplication
+                    Case GroupModel.EvidenceRequiredEnum.WithApplication
                         value = "With Application"
                     Case Else
                         value = ""
@@ -754,9 +754,9 @@ Partial Public Class ActivityPlanViewModel
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     If viewmodePublic = PropertyViewMode.CurrentItem Then
                         ' In CurrentItem mode the field is hidden when the value equals
-                        ' EvidenceRequiredOptions.No. With no linked group the value tested is the
+                        ' GroupModel.EvidenceRequiredEnum.No. With no linked group the value tested is the
                         ' fallback 0.
-                        If GroupID_EvidenceRequired = EvidenceRequiredOptions.No Then
+                        If GroupID_EvidenceRequired = GroupModel.EvidenceRequiredEnum.No Then
                             Return False
                         End If
                         Return True
@@ -1259,11 +1259,11 @@ Partial Public Class ActivityPlanViewModel
                 ' Only the three OverCapacityOptions values have texts. Any other Byte gives an
                 ' empty string. A True from the user hook skips this mapping entirely.
                 Select Case GroupID_OverCapacityOption
-                    Case OverCapacityOptions.Dont_Allow
+                    Case GroupModel.OverCapacityOptionEnum.DontAllow
                         value = "Dont Allow"
-                    Case OverCapacityOptions.Allow
+                    Case GroupModel.OverCapacityOptionEnum.Allow
                         value = "Allow"
-                    Case OverCapacityOptions.Add_to_waiting_list
+                    Case GroupModel.OverCapacityOptionEnum.AddToWaitingList
                         value = "Add to waiting list"
                     Case Else
                         value = ""

@@ -269,7 +269,7 @@ Partial Public Class ActivityPlanViewModel
     Public ReadOnly Property VenueID_Archive_Label As String
         Get
             Dim result = ""
-            If Not Me.UserGetLabelDsc(NameOf(Me.VenueID_Archive), result) Then
+            If Not Me.UserGetLabelDsc("VenueID_Archive", result) Then
                 Return XperiosLanguage.GetLanguageString("Archive", "Archive")
             End If
             Return result
@@ -278,7 +278,7 @@ Partial Public Class ActivityPlanViewModel
 
     Public ReadOnly Property VenueID_Archive_Visible As Boolean
         Get
-            Select Case Me.UserCodeCheckVisibility(NameOf(Me.VenueID_Archive))
+            Select Case Me.UserCodeCheckVisibility("VenueID_Archive")
                 Case Enums.CheckVisibilityEnum.Hide
                     Return False
                 Case Enums.CheckVisibilityEnum.Show

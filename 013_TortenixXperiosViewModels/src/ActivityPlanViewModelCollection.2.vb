@@ -45,7 +45,7 @@ Partial Public Class ActivityPlanViewModelCollection
           .LKActivityPlanModel = loResult.Model
           }
 
-      Dim loActivityPlanVM = New ActivityPlanViewModel(Me, True, , lkActivityPlan)
+      Dim loActivityPlanVM = New ActivityPlanViewModel(Me, True, Nothing, lkActivityPlan)
       Await loActivityPlanVM.InitialiseDataloadAsync()
 
       loReply.ReplyObject = loActivityPlanVM
@@ -81,7 +81,7 @@ Partial Public Class ActivityPlanViewModelCollection
 
         Dim lkActivityPlan As New LKActivityPlanViewModel
         lkActivityPlan.LKActivityPlanModel = lkPlanModel
-        Dim liPlanVm As New ActivityPlanViewModel(Me, True, , lkActivityPlan)
+        Dim liPlanVm As New ActivityPlanViewModel(Me, True, Nothing, lkActivityPlan)
         Await liPlanVm.InitialiseDataloadAsync
       Next
     End Using

@@ -167,9 +167,9 @@ Partial Public Class ActivityPlanViewModelCollection
             Dim LookupQuery = Await Proxy.ActivityPlanLookupByCentreIDAsync(CentreID)
             If LookupQuery.Success Then
                 For Each MD In LookupQuery.ModelList
-                    ' When appending, models whose ModelID already matches a ListID are
+                    ' When appending, models whose ActivityPlan is already listed are
                     ' skipped. After a clear, the check is bypassed.
-                    If ClearList OrElse Not VmList.Any(Function(X) X.ListID = MD.ModelID) Then
+                    If ClearList OrElse Not VmList.Any(Function(X) X.ActivityPlan = MD.ActivityPlan) Then
                         Await New ActivityPlanViewModel(Me, True, Nothing, New LKActivityPlanViewModel() With {.LKActivityPlanModel = MD}, False).InitialiseDataloadAsync()
                     End If
                 Next

@@ -29,7 +29,7 @@ Partial Public Class ActivityPlanViewModelCollection
                 Dim LoopActivityPlanModel = ActivityPlanModel
                 ' A plan already in the list is skipped only when appending; after a clear the
                 ' list starts empty.
-                If Not ClearList AndAlso VmList.Any(Function(x) x.ActivityPlanID = LoopActivityPlanModel.ActivityPlanID) Then Continue For
+                If Not ClearList AndAlso VmList.Any(Function(x) x.ActivityPlan = LoopActivityPlanModel.ActivityPlan) Then Continue For
 
                 'Get LKVM
                 Await New ActivityPlanViewModel(Me, True, Nothing, New LKActivityPlanViewModel With {.LKActivityPlanModel = LoopActivityPlanModel}, False).InitialiseDataloadAsync()
@@ -43,7 +43,7 @@ Partial Public Class ActivityPlanViewModelCollection
         Dim ActivityPlanVM As ActivityPlanViewModel
         Dim ReturnContext As New ServerObjectReplyContext(Of ActivityPlanViewModel)
         ' A plan already in the list is returned without a server call.
-        ActivityPlanVM = Me.VmList.Where(Function(x) x.ActivityPlanID = ActivityPlan).FirstOrDefault
+        ActivityPlanVM = Me.VmList.Where(Function(x) x.ActivityPlan = ActivityPlan).FirstOrDefault
         If ActivityPlanVM Is Nothing Then
             ActivityPlanVM = New ActivityPlanViewModel(Me, False, Nothing, Nothing, False)
             Using ActivityPlanProxy As New ActivityPlanProxy(UseMaster, False)

@@ -115,13 +115,13 @@ Partial Public Class ActivityPlanViewModelCollection
         Select Case DropDetail.SourceName
 
             ' Drops from GridPupilActivityList match this case and do nothing. Without it they
-            ' would reach HandleDropAsync.
+            ' would reach the base DropExecuteAsync.
             Case "GridPupilActivityList"
 
 
             Case Else
 
-                Await HandleDropAsync(DropDetail)
+                Await MyBase.DropExecuteAsync(DropDetail)
 
         End Select
 

@@ -131,10 +131,10 @@ Partial Public Class ActivityPlanViewModelCollection
 
                         ' For contact category 32 on a plan with a venue, the picked entry is
                         ' kept as the teacher activity. Selection then switches to the diary
-                        ' entry whose PersonnelID equals that VenueID.
+                        ' entry whose Owner is that VenueID.
                         If SelectedActivity.ContactCategory = 32 AndAlso DiaryViewModelCollection.SelectedActivityPlanYearViewModel.ActivityPlanViewModel.VenueID IsNot Nothing Then
                             SelectedTeacherActivity = SelectedActivity
-                            SelectedActivity = DiaryViewModelCollection.VmList.Where(Function(vm) vm.ActivityPlanViewModel.PersonnelID = DiaryViewModelCollection.SelectedActivityPlanYearViewModel.ActivityPlanViewModel.VenueID).FirstOrDefault
+                            SelectedActivity = DiaryViewModelCollection.VmList.Where(Function(vm) vm.Owner = DiaryViewModelCollection.SelectedActivityPlanYearViewModel.ActivityPlanViewModel.VenueID).FirstOrDefault
                         End If
                         ' Records the start at selection time, so a later ActivityChanged can
                         ' compare the move against it and restore it.

@@ -45,7 +45,7 @@ Partial Public Class ActivityPlanViewModelCollection
             Await newActivityPlanViewModel.InitialiseDataloadAsync().ConfigureAwait(True)
 
             ' Bit test: year rows load only when that flag bit was requested.
-            If (ActivityPlanDependantsFlag And ActivityPlanDependantEnum.ActivityPlanYearViewModelCollection) Then
+            If (ActivityPlanDependantsFlag And ActivityPlanDependantEnum.ActivityPlanYearModel) Then
                 Await newActivityPlanViewModel.ActivityPlanYearViewModelCollection.LoadDependantListAsync(reply.Model.ActivityPlanYearModels).ConfigureAwait(True)
             End If
 

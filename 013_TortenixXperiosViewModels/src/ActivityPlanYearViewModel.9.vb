@@ -171,20 +171,8 @@ Partial Public Class ActivityPlanYearViewModel
         End Select
     End Function
 
-    ''' <summary>
-    ''' The ActivityRate lookup keeps only rates whose service type is StandardRate, even when
-    ''' the plan is Residential. Every item must implement ILKActivityRateViewModel, or
-    ''' DirectCast throws. A missing plan or any other category returns Nothing instead of a
-    ''' list.
-    ''' </summary>
     Public Overrides Function FilterLookup(Of T As ILKBaseViewModel)(LKName As String, LKList As List(Of T)) As List(Of T)
         Select Case LKName
-            Case "ActivityRate"
-                If Me.ActivityPlanViewModel IsNot Nothing AndAlso (Me.ActivityPlanViewModel.ServiceType_ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.StandardRate OrElse Me.ActivityPlanViewModel.ServiceType_ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.Residential) Then
-                    Return LKList.Where(Function(itm) (DirectCast(itm, LK.ILKActivityRateViewModel)).ActivityRate IsNot Nothing AndAlso (DirectCast(itm, LK.ILKActivityRateViewModel)).ActivityRate.ServiceType IsNot Nothing AndAlso (DirectCast(itm, LK.ILKActivityRateViewModel)).ActivityRate.ServiceType.ServiceTypeCategory = ServiceTypeModel.ServiceTypeCategoryEnum.StandardRate).ToList
-                Else
-                    Return Nothing
-                End If
             Case Else
                 Return MyBase.FilterLookup(Of T)(LKName, LKList)
         End Select
@@ -193,6 +181,20 @@ Partial Public Class ActivityPlanYearViewModel
 #End Region
 
 #Region "Methods"
+
+    ''' <summary>
+    ''' Diary changes apply from the first term that has sessions.
+    ''' </summary>
+    Private Sub SetDiariseFromAcademicYearTerm()
+        Dim Terms = {New With {.Sessions = Term1Sessions, .Term = LKAcademicYearTerm1ViewModel},
+                     New With {.Sessions = Term2Sessions, .Term = LKAcademicYearTerm2ViewModel},
+                     New With {.Sessions = Term3Sessions, .Term = LKAcademicYearTerm3ViewModel},
+                     New With {.Sessions = Term4Sessions, .Term = LKAcademicYearTerm4ViewModel},
+                     New With {.Sessions = Term5Sessions, .Term = LKAcademicYearTerm5ViewModel},
+                     New With {.Sessions = Term6Sessions, .Term = LKAcademicYearTerm6ViewModel}}
+        Dim FirstTerm = Terms.FirstOrDefault(Function(x) x.Sessions > 0 AndAlso x.Term IsNot Nothing)
+        DiariseFromAcademicYearTerm = If(FirstTerm Is Nothing, CType(Nothing, Guid?), FirstTerm.Term.ID)
+    End Sub
 
     Private Sub RevertChanges()
         ' This restores the values captured by SaveOriginalValues. If that was never called,

@@ -23,7 +23,7 @@ Partial Public Class ActivityRateViewModel
 
             ' The language list is requested from offset 0 with a page size of
             ' ZendevioSupportedLanguageList.Count.
-            mResultUnsafe = Await mActivityRateDataProxy.GetLanguageModelListAsync(False, 0, ZendevioSupportedLanguageList.Count)
+            mResultUnsafe = Await mActivityRateDataProxy.GetLanguageModelListAsync(False, 0, Zendevio.Models.Culture.ZendevioSupportedLanguageList.Count)
             If Not mResultUnsafe.Success Then
                 Return mResultUnsafe.ToServerReplyContext
             End If

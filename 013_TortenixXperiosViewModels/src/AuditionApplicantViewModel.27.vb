@@ -80,32 +80,6 @@ Partial Public Class AuditionApplicantViewModel
 #End Region 'LKDataLoadable Overrides
 
 
-#Region " LK - AuditionTimeSlot_AuditionTimeSlotLK : LowerKeyAuditionTimeSlot "
-
-    Protected Overridable Async Function EnsureAuditionTimeSlot_AuditionTimeSlotLKLoadedAsync() As Task
-        ' Fetches only when nothing is cached or the cached ID no longer matches
-        ' AuditionTimeSlot. Changing the slot forces a reload, and the same slot reuses the
-        ' cache.
-        If Me.m_AuditionTimeSlot_AuditionTimeSlotLK Is Nothing OrElse Me.m_AuditionTimeSlot_AuditionTimeSlotLK.ID <> Me.AuditionTimeSlot Then
-            Dim ClientProxy As New Tortenix.Xperios.DataProxy.AuditionTimeSlotProxy(Me.UseMaster, False)
-            Dim ReplyModel As ServerLKModelReplyContext(Of LKAuditionTimeSlotModel) = Await ClientProxy.AuditionTimeSlotLookupItemAsync(CType(Me.AuditionTimeSlot, Guid))
-            ' On failure the old cached lookup is kept and an error is shown. The ID still
-            ' mismatches, so the next call tries again.
-            If Not ReplyModel.Success Then
-                DisplayErrorMessage("Lookup AuditionTimeSlot", ReplyModel.ErrorContext, Nothing)
-            Else
-                Me.m_AuditionTimeSlot_AuditionTimeSlotLK = New LKAuditionTimeSlotViewModel() With {.LKAuditionTimeSlotModel = ReplyModel.Model}
-                ' Both names are raised so bindings on the lookup and on the display name
-                ' refresh together.
-                Me.RaisePropertyChanged("AuditionTimeSlot_AuditionTimeSlotLK")
-                Me.RaisePropertyChanged("AuditionTimeSlot_DisplayName")
-                Me.LookupPopulated("AuditionTimeSlot_AuditionTimeSlotLK")
-            End If
-        End If
-
-    End Function
-
-#End Region ' LKSource - AuditionTimeSlot: LowerKeyAuditionTimeSlot
 
 
 #Region " LK - Booker_ContactLK : LowerKeyContact "

@@ -948,11 +948,19 @@ Public ReadOnly Property DiscountCodeID_NoUsed() As Integer
     ''' later changes.
     ''' </summary>
     Public Async Function EnsureInvoiceTransID_DLInvoiceLKLoadedAsync() As Task
-        If Me.DLInvoiceLK Is Nothing AndAlso Me.InvoiceTransID IsNot Nothing Then
+        If Me.m_InvoiceTransID_DLInvoiceLK Is Nothing AndAlso Me.InvoiceTransID IsNot Nothing Then
             ' The check above and this assignment are separated by the Await, so overlapping
-            ' calls can each start a load, and the call that finishes last sets the property.
-            ' If the loader yields Nothing, a later call will try again.
-            Me.DLInvoiceLK = Await JoinLoader.EnsureLKLoaded(Of LKInvoiceViewModel)("tblInvoice", {{"InvoiceTransID", Me.InvoiceTransID}})
+            ' calls can each start a load, and the call that finishes last sets the lookup.
+            ' A failed load leaves it Nothing, so a later call will try again.
+            Dim Reply As ServerLKModelReplyContext(Of LKDLInvoiceModel) = Await New DLInvoiceProxy(Me.UseMaster, False).DLInvoiceLookupItemAsync(CType(Me.InvoiceTransID, Guid))
+            If Not Reply.Success Then
+                DisplayErrorMessage("Lookup DLInvoice", Reply.ErrorContext, Nothing)
+            Else
+                Me.m_InvoiceTransID_DLInvoiceLK = New LKDLInvoiceViewModel With {.LKDLInvoiceModel = Reply.Model}
+                RaisePropertyChanged("InvoiceTransID_DLInvoiceLK")
+                RaisePropertyChanged("InvoiceTransID_DisplayName")
+                Me.LookupPopulated("InvoiceTransID_DLInvoiceLK")
+            End If
         End If
     End Function
 #End Region

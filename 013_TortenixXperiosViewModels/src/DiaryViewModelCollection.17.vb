@@ -160,4 +160,68 @@ Partial Public Class DiaryViewModelCollection
         Return lResult
     End Function
 
+    ''' <summary>
+    ''' Gets the diary of the group for the year and month, as the teacher lookup does.
+    ''' </summary>
+    Public Async Function GetDiaryByGroupYearMonthLookupAsync(ByVal GroupID As Guid, ByVal Year As Integer, ByVal Month As Integer) As Task(Of ServerReplyContext)
+        Dim lResult As New ServerReplyContext
+
+        If MonthsLoaded.Contains(Year & Month) Then
+            '-- NOTHING TO DO: ALREADY LOADED
+        Else
+            Dim lLoadLookupsResult = Await LoadLookupsAsync()
+            Dim lLoadResult = Await New DiaryProxy().DiaryLookupByGroupIDYearMonthAsync(GroupID, Year, Month)
+
+            If Not lLoadResult.Success Then
+                DisplayErrorMessage("Get Diary", lLoadResult.ErrorContext)
+                lResult.SetError(lLoadResult.ErrorContext, "")
+                Return lResult
+            End If
+            For Each mDiaryModel In lLoadResult.ModelList.OrderBy(Function(x) x.StartDateTime)
+                Dim lDiaryVM = VmList.Where(Function(x) x.DiaryID = mDiaryModel.DiaryID).FirstOrDefault
+
+                If lDiaryVM Is Nothing Then
+                    Dim lLKDiaryVM As New LKDiaryViewModel With {.LKDiaryModel = mDiaryModel}
+                    Dim lNewDiaryVM = New DiaryViewModel(Me, True, Nothing, lLKDiaryVM, False) With {.OwningCalendarId = "cal1"}
+                    lNewDiaryVM.OwningResourceId = lNewDiaryVM.Owner.ToString.ToUpper
+                End If
+            Next
+
+            MonthsLoaded.Add(Year & Month)
+        End If
+        Return lResult
+    End Function
+
+    ''' <summary>
+    ''' Gets the diary of the event for the year and month, as the teacher lookup does.
+    ''' </summary>
+    Public Async Function GetDiaryByEventIDYearMonthLookupAsync(ByVal EventID As Guid, ByVal Year As Integer, ByVal Month As Integer) As Task(Of ServerReplyContext)
+        Dim lResult As New ServerReplyContext
+
+        If MonthsLoaded.Contains(Year & Month) Then
+            '-- NOTHING TO DO: ALREADY LOADED
+        Else
+            Dim lLoadLookupsResult = Await LoadLookupsAsync()
+            Dim lLoadResult = Await New DiaryProxy().DiaryLookupByEventIDYearMonthAsync(EventID, Year, Month)
+
+            If Not lLoadResult.Success Then
+                DisplayErrorMessage("Get Diary", lLoadResult.ErrorContext)
+                lResult.SetError(lLoadResult.ErrorContext, "")
+                Return lResult
+            End If
+            For Each mDiaryModel In lLoadResult.ModelList.OrderBy(Function(x) x.StartDateTime)
+                Dim lDiaryVM = VmList.Where(Function(x) x.DiaryID = mDiaryModel.DiaryID).FirstOrDefault
+
+                If lDiaryVM Is Nothing Then
+                    Dim lLKDiaryVM As New LKDiaryViewModel With {.LKDiaryModel = mDiaryModel}
+                    Dim lNewDiaryVM = New DiaryViewModel(Me, True, Nothing, lLKDiaryVM, False) With {.OwningCalendarId = "cal1"}
+                    lNewDiaryVM.OwningResourceId = lNewDiaryVM.Owner.ToString.ToUpper
+                End If
+            Next
+
+            MonthsLoaded.Add(Year & Month)
+        End If
+        Return lResult
+    End Function
+
 End Class

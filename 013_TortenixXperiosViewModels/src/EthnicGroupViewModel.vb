@@ -754,5 +754,20 @@ Partial Public Class EthnicGroupViewModel
         Return arc
     End Function
 
+    ''' <summary>
+    ''' Where two rows of the lookup list share a position, numbers the rows 1, 2, 3 ... in
+    ''' position order and writes each row whose position changes through ResolvePositionAsync.
+    ''' </summary>
+    Private Async Function ResolveDuplicatesAsync() As Task
+        If LKEthnicGroupViewModelCollection Is Nothing OrElse LKEthnicGroupViewModelCollection.VMFilteredLK Is Nothing Then Return
+        Dim Rows = LKEthnicGroupViewModelCollection.VMFilteredLK.OrderBy(Function(s) s.Position).ToList
+        If Rows.Select(Function(s) s.Position).Distinct.Count = Rows.Count Then Return
+        Dim NewPosition As Integer = 0
+        For Each Row In Rows
+            NewPosition += 1
+            If Row.Position <> NewPosition Then Await ResolvePositionAsync(Row.ID, NewPosition)
+        Next
+    End Function
+
 
 End Class

@@ -27,10 +27,11 @@ Partial Public Class EventDelegateViewModel
                 ' The cached lookup counts as stale when it is missing or its ID no longer matches
                 ' DepositInvoiceTransID. The reload runs on a background task and is not awaited,
                 ' so this getter returns the instance as it stands. Callers can read the previous
-                ' invoice's values until LoadAsync completes.
+                ' invoice's values until the load completes.
                 If m_DepositInvoiceTransID_DLInvoiceLK Is Nothing OrElse m_DepositInvoiceTransID_DLInvoiceLK.ID <> DepositInvoiceTransID Then
                     Task.Run(async Function() As Task
-                                 Await m_DepositInvoiceTransID_DLInvoiceLK?.LoadAsync(DepositInvoiceTransID)
+                                 Dim LK As New LKDLInvoiceViewModel
+                                 If (Await LK.EnsureItemLoadedAsync(DepositInvoiceTransID.Value)).Success Then DepositInvoiceTransID_DLInvoiceLK = LK
                              End Function)
                 End If
             End If

@@ -83,13 +83,10 @@ Partial Public Class EventDelegateViewModel
         End Get
         Set(ByVal value As LKEventViewModel)
             ' This returns early only when the same non-null instance is assigned again.
-            ' Assigning Nothing always raises both events and clears the cached item, but it
+            ' Assigning Nothing always raises the change notice and clears the cached item, but it
             ' leaves EventID as it is.
             If (value IsNot Nothing) AndAlso (m_EventID_EventLK Is value) Then Return
 
-            ' Changing is raised before the field is replaced and Changed after it, so
-            ' listeners see the old value first and then the new one.
-            RaiseEvent MVVMPropertyChanging("EventID_EventLK")
 
 
             m_EventID_EventLK = value
@@ -108,7 +105,7 @@ Partial Public Class EventDelegateViewModel
                 End If
             End If
 
-            RaiseEvent MVVMPropertyChanged("EventID_EventLK")
+            RaisePropertyChanged("EventID_EventLK")
         End Set
     End Property
 

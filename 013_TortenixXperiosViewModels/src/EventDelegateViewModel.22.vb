@@ -37,7 +37,7 @@ Public Partial Class EventDelegateViewModel
             ' The placeholder is non-empty, so the field passes the View-mode empty test in
             ' the designer.
             If Bootstrapper.IsDesignMode Then Return "(SEN Value)"
-            Return PupilID_PupilLK?.SEN
+            Return PupilID_PupilLK?.SEND
         End Get
     End Property
 

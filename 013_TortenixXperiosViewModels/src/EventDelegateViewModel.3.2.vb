@@ -193,7 +193,7 @@ Partial Public Class EventDelegateViewModel
                 ' stay in step.
                 If ChangePropertyValue(ItemModel.SiblingDiscountValue, value, NameOf(SiblingDiscountValue)) Then
                     RaisePropertyChanged(NameOf(SiblingDiscountValue))
-                    RaisePropertyChanged(NameOf(SiblingDiscountValue_Formatted))
+                    RaisePropertyChanged("SiblingDiscountValue_Formatted")
                 End If
                 ItemModel.MarkAsModified()
                 If Attached Then

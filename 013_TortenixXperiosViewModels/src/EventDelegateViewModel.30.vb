@@ -56,7 +56,7 @@ Partial Public Class EventDelegateViewModel
                     ' Visibility depends on whether the value is set, so a change from or to
                     ' Nothing must refresh the Visible binding and the linked lookup item.
                     RaisePropertyChanged(NameOf(AdditionalInformationForm_Visible))
-                    RaisePropertyChanged(NameOf(AdditionalInformationForm_AdditionalInformationFormLK))
+                    RaisePropertyChanged(NameOf(AdditionalInformationForm_TortenixFormLK))
 
                 End If
 
@@ -557,7 +557,7 @@ Partial Public Class EventDelegateViewModel
                     ' As with Booker, Bursary1_Visible and the Bursary1 lookup are refreshed
                     ' because both depend on this value.
                     RaisePropertyChanged(NameOf(Bursary1_Visible))
-                    RaisePropertyChanged(NameOf(Bursary1_Bursary1LK))
+                    RaisePropertyChanged(NameOf(Bursary1_BursaryLK))
 
                 End If
 

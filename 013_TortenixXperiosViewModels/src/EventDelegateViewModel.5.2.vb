@@ -468,7 +468,7 @@ Partial Public Class EventDelegateViewModel
                 If ChangePropertyValue(ItemModel.InvoiceTransID, value, NameOf(InvoiceTransID)) Then
                     RaisePropertyChanged(NameOf(InvoiceTransID))
                     RaisePropertyChanged(NameOf(InvoiceTransID_Visible))
-                    RaisePropertyChanged(NameOf(Me.InvoiceTransID_InvoiceTransIDLK))
+                    RaisePropertyChanged(NameOf(Me.InvoiceTransID_DLInvoiceLK))
                 End If
                 ItemModel.MarkAsModified()
                 If Me.Attached Then

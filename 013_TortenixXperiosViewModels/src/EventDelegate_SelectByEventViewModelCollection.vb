@@ -60,7 +60,7 @@ Public Class EventDelegate_SelectByEventViewModelCollection : Inherits ListBaseV
 
     ServerReply = Await (New EventDelegateProxy(Me.UseMaster, False)).SelectByEventAsync(EventID)
 
-    Call Await Me.LoadListAsync(ServerReply)
+    Await Me.LoadListAsync(ServerReply)
 
     Return ServerReply
   End Function
@@ -77,7 +77,7 @@ Public Class EventDelegate_SelectByEventViewModelCollection : Inherits ListBaseV
         Dim EventViewModel As EventDelegate_SelectByEventViewModel = New EventDelegate_SelectByEventViewModel(Me, True) With {.ItemModel = EventDelegate_SelectByEventModel}
         ' Entries load one at a time; an exception here stops the loop after the list was already
         ' cleared.
-        Call Await EventViewModel.InitialiseDataloadAsync
+        Await EventViewModel.InitialiseDataloadAsync
       Next
 
       Call Me.RaisePropertyChanged("vmList")

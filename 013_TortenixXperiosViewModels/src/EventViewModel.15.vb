@@ -298,7 +298,7 @@ Partial Public Class EventViewModel
     Public ReadOnly Property PrimaryTeacherID_Archive_Label As String
         Get
             Dim val As String = ""
-            If UserGetLabelDsc(NameOf(PrimaryTeacherID_Archive), val) = False Then
+            If UserGetLabelDsc("PrimaryTeacherID_Archive", val) = False Then
                 Return XperiosLanguage.GetLanguageString("Archive", "Archive")
             Else
                 Return val
@@ -313,7 +313,7 @@ Partial Public Class EventViewModel
     ''' </summary>
     Public ReadOnly Property PrimaryTeacherID_Archive_Visible As Boolean
         Get
-            Select Case UserCodeCheckVisibility(NameOf(PrimaryTeacherID_Archive))
+            Select Case UserCodeCheckVisibility("PrimaryTeacherID_Archive")
                 Case TortenixCoreEnums.CheckVisibilityEnum.Hide
                     Return False
                 Case TortenixCoreEnums.CheckVisibilityEnum.Show

@@ -141,7 +141,7 @@ Partial Public Class EventViewModel
       ServerReply.SetError("Save Event", "Event Code may only contain alphanumeric characters with no spaces.", "")
       Return ServerReply
 
-    ElseIf ServiceType_ServiceTypeCategory <> ServiceTypeModel.ServiceTypeCategories.Event Then
+    ElseIf ServiceType_ServiceTypeCategory <> ServiceTypeModel.ServiceTypeCategoryEnum.Events Then
       ServerReply.SetError("Save Event", "Please select a Service Type with an Event Category Type", "")
       Return ServerReply
 

@@ -154,6 +154,14 @@ Partial Public Class EventViewModel
 
     End Function
 
+    ''' <summary>
+    ''' Saves the validated ledger changes (the delegates' invoices and vouchers), as the group card
+    ''' does before its base save processing.
+    ''' </summary>
+    Private Async Function InvoiceVoucherManagementAsync() As Task(Of ServerReplyContext)
+        Return Await Me.ContactLedgerViewModelCollection.UpdateListAsync(ObjectStateActionEnum.Update)
+    End Function
+
 #End Region
 
 #End Region

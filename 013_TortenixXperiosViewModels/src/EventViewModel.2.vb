@@ -226,7 +226,7 @@ Partial Public Class EventViewModel
                     RaisePropertyChanged(NameOf(ApprovedBy_Visible))
                     ' The lookup item shown for the key is derived from it and is refreshed with
                     ' it.
-                    RaisePropertyChanged(NameOf(ApprovedBy_ApprovedByLK))
+                    RaisePropertyChanged(NameOf(ApprovedBy_UserLK))
 
                 End If
 
@@ -549,7 +549,7 @@ Partial Public Class EventViewModel
                     RaisePropertyChanged(NameOf(CentreID))
                     ' The lookup item derived from CentreID is refreshed with it. CentreID is not
                     ' nullable, so there is no IsChecked toggle and no Visible refresh here.
-                    RaisePropertyChanged(NameOf(CentreID_CentreIDLK))
+                    RaisePropertyChanged(NameOf(CentreID_CentreLK))
 
                 End If
 
@@ -866,7 +866,7 @@ Partial Public Class EventViewModel
                     ' the key, so all three are refreshed together.
                     RaisePropertyChanged(NameOf(CreatedBy))
                     RaisePropertyChanged(NameOf(CreatedBy_Visible))
-                    RaisePropertyChanged(NameOf(CreatedBy_CreatedByLK))
+                    RaisePropertyChanged(NameOf(CreatedBy_UserLK))
 
                 End If
 

@@ -120,7 +120,7 @@ Partial Public Class EventViewModel
         Dim reply As ServerReplyContext
 
         ' Extras load only when the EventExtras bit is set in the mask passed to GetItemAsync.
-        If (IncludeDependantsMask And IncludeDependantEnum.EventExtras) Then
+        If (IncludeDependantsMask And EventDependantEnum.EventExtraModel) Then
             Await Me.EventExtraViewModelCollection.LoadDependantListAsync(Me.ItemModel.EventExtraModels)
             Me.EventExtraViewModelCollection.RefreshCollectionList(SetCurrentRecordEnum.DoNotChangeCurrentRecord)
         End If

@@ -6,6 +6,15 @@ Partial Public Class ExamRecordViewModel
 
 #Region " DataField(s) & Navigation Properties "
 
+    <Global.Tortenix.Xperios.Core.VSEditor("tblPupil", "ZendevioContactID")> _
+    Public ReadOnly Property PupilID_ZendevioContactID As Guid?
+        Get
+            If Bootstrapper.IsDesignMode Then Return Nothing
+            ' When no pupil is linked this returns Nothing.
+            Return If((Me.PupilID_PupilLK Is Nothing), Nothing, Me.PupilID_PupilLK.ZendevioContactID)
+        End Get
+    End Property
+
     Public ReadOnly Property PupilID_ZendevioContactID_Visible As Boolean
         Get
             ' Visibility is resolved in a fixed order. An explicit Hide or Show from

@@ -37,7 +37,7 @@ Partial Public Class ExamRecordViewModel
             ActivityLK = New List(Of LKActivityViewModel)
         End If
         RaisePropertyChanged(NameOf(AvailableActivityLK))
-        RaisePropertyChanged(NameOf(Activity_DisplayName))
+        RaisePropertyChanged("Activity_DisplayName")
 
         Dim msgnnkk_35 As ServerLKModelListReplyContext(Of LKExamBoardModel) = Await New ExamBoardProxy(UseMaster, False).ExamBoardLookupAsync("").ConfigureAwait(False)
 
@@ -51,7 +51,7 @@ Partial Public Class ExamRecordViewModel
             ExamBoardLK = New List(Of LKExamBoardViewModel)
         End If
         RaisePropertyChanged(NameOf(AvailableExamBoardLK))
-        RaisePropertyChanged(NameOf(ExamBoard_DisplayName))
+        RaisePropertyChanged("ExamBoard_DisplayName")
 
         Dim msgnnkk_60 As ServerLKModelListReplyContext(Of LKExamBoardGradeModel) = Await New ExamBoardGradeProxy(UseMaster, False).ExamBoardGradeLookupAsync("").ConfigureAwait(False)
 
@@ -65,7 +65,7 @@ Partial Public Class ExamRecordViewModel
             ExamBoardGradeLK = New List(Of LKExamBoardGradeViewModel)
         End If
         RaisePropertyChanged(NameOf(AvailableExamBoardGradeLK))
-        RaisePropertyChanged(NameOf(ExamBoardGrade_DisplayName))
+        RaisePropertyChanged("ExamBoardGrade_DisplayName")
 
         Dim msgnnkk_85 As ServerLKModelListReplyContext(Of LKSubjectModel) = Await New SubjectProxy(UseMaster, False).SubjectLookupAsync("").ConfigureAwait(False)
 
@@ -79,7 +79,7 @@ Partial Public Class ExamRecordViewModel
             SubjectLK = New List(Of LKSubjectViewModel)
         End If
         RaisePropertyChanged(NameOf(AvailableSubjectLK))
-        RaisePropertyChanged(NameOf(Subject_DisplayName))
+        RaisePropertyChanged("Subject_DisplayName")
 
         Dim msgnnkk_110 As ServerLKModelListReplyContext(Of LKTeacherModel) = Await New TeacherProxy(UseMaster, False).TeacherLookupAsync("").ConfigureAwait(False)
 
@@ -93,7 +93,7 @@ Partial Public Class ExamRecordViewModel
             TeacherLK = New List(Of LKTeacherViewModel)
         End If
         RaisePropertyChanged(NameOf(AvailableTeacherLK))
-        RaisePropertyChanged(NameOf(TeacherID_DisplayName))
+        RaisePropertyChanged("TeacherID_DisplayName")
 
         ' Runs only after all five lists have been assigned.
         Await LoadLookupsCompletedAsync()

@@ -131,16 +131,13 @@ Partial Public Class ExamSessionApplicantViewModel
 #Region "LK Lookups"
 
     ''' <summary>
-    ''' Does nothing when the applicant has no grade lookup. Otherwise it waits for that lookup's
-    ''' own lookups to load. The caller is not told which of the two happened.
+    ''' Loads the grade lookup for ExamSessionGrade. Does nothing when no grade is selected; on
+    ''' failure the cached lookup stays as it was. The caller is not told which happened.
     ''' </summary>
     Public Async Function EnsureExamSessionGrade_ExamSessionGradeLKLoadedAsync() As Task
-        Dim LkData As LKExamSessionGradeViewModel = Me.ExamSessionGrade_ExamSessionGradeLK
-        If LkData Is Nothing Then
-            Return
-        Else
-            Await LkData.EnsureAllLookupsLoadedAsync()
-        End If
+        If Me.ExamSessionGrade = Guid.Empty Then Return
+        Dim Response = Await (New ExamSessionGradeProxy).ExamSessionGradeLookupItemAsync(Me.ExamSessionGrade)
+        If Response.Success = True Then ExamSessionGrade_ExamSessionGradeLK = New LKExamSessionGradeViewModel With {.LKExamSessionGradeModel = Response.Model}
     End Function
 
 #End Region
@@ -438,16 +435,12 @@ Partial Public Class ExamSessionApplicantViewModel
 #Region "LK Lookups"
 
     ''' <summary>
-    ''' Like the grade version, it returns without loading anything when there is no time slot
-    ''' lookup.
+    ''' Like the grade version, it returns without loading anything when no time slot is booked.
     ''' </summary>
     Public Async Function EnsureExamSessionTimeSlot_ExamSessionTimeSlotLKLoadedAsync() As Task
-        Dim LkData As LKExamSessionTimeSlotViewModel = Me.ExamSessionTimeSlot_ExamSessionTimeSlotLK
-        If LkData Is Nothing Then
-            Return
-        Else
-            Await LkData.EnsureAllLookupsLoadedAsync()
-        End If
+        If Me.ExamSessionTimeSlot Is Nothing Then Return
+        Dim Response = Await (New ExamSessionTimeSlotProxy).ExamSessionTimeSlotLookupItemAsync(Me.ExamSessionTimeSlot.Value)
+        If Response.Success = True Then ExamSessionTimeSlot_ExamSessionTimeSlotLK = New LKExamSessionTimeSlotViewModel With {.LKExamSessionTimeSlotModel = Response.Model}
     End Function
 
 #End Region

@@ -348,7 +348,7 @@ Partial Public Class ExamSessionApplicantViewModel
                     ' each read made while the IDs differ starts another refresh.
                     Task.Run(
                     Async Function() As Task
-                        Await m_InvoiceTransID_DLInvoiceLK.RefreshAsync()
+                        Await EnsureInvoiceTransID_DLInvoiceLKLoadedAsync()
                     End Function)
                 End If
             Else

@@ -120,7 +120,7 @@ Partial Public Class ExamSessionApplicantViewModel
             End If
             ' Returns Nothing until the lookup has loaded. If several rows carry the same grade,
             ' the first one wins.
-            Return ExamSessionGradeLK.Where(Function(t) t.ExamSessionGrade = ExamSessionGrade_ExamSessionGradeLK.ExamSessionGrade).FirstOrDefault
+            Return ExamSessionGradeLK.Where(Function(t) t.ID = ExamSessionGrade_ExamSessionGradeLK.ID).FirstOrDefault
         End Get
     End Property
 

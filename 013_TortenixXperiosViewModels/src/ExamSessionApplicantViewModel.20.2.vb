@@ -115,7 +115,7 @@ Partial Public Class ExamSessionApplicantViewModel
             Else
                 Dim LK = PupilID_PupilLK
                 If LK Is Nothing Then Return Nothing
-                Return LK.SEN
+                Return LK.SEND
             End If
         End Get
     End Property

@@ -52,6 +52,16 @@ Public m_InvoiceTransID_DLInvoiceLK As LKDLInvoiceViewModel
   Public Async Function LoadInvoiceTransID_DLInvoiceLKAsync() As System.Threading.Tasks.Task
     Await Me.EnsureInvoiceTransID_DLInvoiceLKLoadedAsync()
   End Function
+
+  ''' <summary>
+  ''' Loads the invoice behind InvoiceTransID. Does nothing without an invoice; on failure the
+  ''' cached lookup stays as it was.
+  ''' </summary>
+  Public Async Function EnsureInvoiceTransID_DLInvoiceLKLoadedAsync() As System.Threading.Tasks.Task
+    If Me.InvoiceTransID Is Nothing Then Return
+    Dim LK As New LKDLInvoiceViewModel
+    If (Await LK.EnsureItemLoadedAsync(Me.InvoiceTransID.Value)).Success Then Me.InvoiceTransID_DLInvoiceLK = LK
+  End Function
 #End Region
 
 #Region "Looked Up By (ExamSessionGrade_ExamSessionGradeLK)"

@@ -80,7 +80,7 @@ Partial Public Class GroupEquipmentOrderViewModel
             End If
 
             RaisePropertyChanged(NameOf(AvailableGroupEquipmentLK))
-            RaisePropertyChanged(NameOf(GroupEquipment_DisplayName))
+            RaisePropertyChanged(NameOf(GroupEquipment_GroupEquipmentDsc))
 
 
             Dim VATCodeProxy As New VATCodeProxy(UseMaster, False)
@@ -99,7 +99,7 @@ Partial Public Class GroupEquipmentOrderViewModel
             End If
 
             RaisePropertyChanged(NameOf(AvailableVATCodeLK))
-            RaisePropertyChanged(NameOf(VATCode_DisplayName))
+            RaisePropertyChanged(NameOf(VATCode_VATCodeDsc))
 
 
         End If

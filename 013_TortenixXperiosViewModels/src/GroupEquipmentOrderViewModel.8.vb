@@ -22,20 +22,6 @@ Partial Public Class GroupEquipmentOrderViewModel
 #End Region 'Server Operations
 
 #Region "Client Operations"
-    ''' <summary>
-    ''' Completes only once the invoice lookup has finished loading.
-    ''' </summary>
-    Private Async Function EnsureInvoiceLookupsLoadedAsync() As Task
-
-        Await EnsureInvoiceTransID_DLInvoiceLKLoadedAsync()
-
-    End Function
-
-    Private Async Function EnsureGroupMemberLookupsLoadedAsync() As Task
-
-        Await EnsureGroupMemberID_GroupMemberLKLoadedAsync()
-
-    End Function
 
 #End Region 'Client Operations
 

@@ -9,18 +9,18 @@ Public Class LKConsultationEventServiceTypeViewModelCollection : Inherits LKBase
     Public ReadOnly Property VMFilteredLK As IEnumerable(Of LKConsultationEventServiceTypeViewModel)
         Get
             ' A 36-character filter with "-" at position 8 is taken as identifier text, so no text
-            ' filtering is applied and only the first LKLength items are returned.
+            ' filtering is applied and only the first LookupTakeNo items are returned.
             If (Me.LKFilter.Length = 36 AndAlso Me.LKFilter.Substring(8, 1) = "-") Then
-                Return (From x As LKConsultationEventServiceTypeViewModel In Me.VMLK Take Me.LKLength)
+                Return (From x As LKConsultationEventServiceTypeViewModel In Me.VMLK Take XperiosViewModel.LookupTakeNo)
             Else
                 Try
                     ' Returns Nothing before any load, and also on any exception while filtering.
                     If Me.VMLK Is Nothing Then Return Nothing
                     Dim b As IEnumerable(Of LKConsultationEventServiceTypeViewModel) = Me.GetFilteredLKList()
                     If b IsNot Nothing Then
-                        Return (From x As LKConsultationEventServiceTypeViewModel In b Take Me.LKLength).ToList()
+                        Return (From x As LKConsultationEventServiceTypeViewModel In b Take XperiosViewModel.LookupTakeNo).ToList()
                     Else
-                        Return (From x As LKConsultationEventServiceTypeViewModel In Me.VMLK Take Me.LKLength).ToList()
+                        Return (From x As LKConsultationEventServiceTypeViewModel In Me.VMLK Take XperiosViewModel.LookupTakeNo).ToList()
                     End If
                 Catch ex As Exception
                     Return Nothing

@@ -13,7 +13,7 @@ Public Class LKDepartmentViewModelCollection
             ' matched exactly. Guid.ToString produces lowercase, so the filter must be lowercase
             ' to match. Archive state and the take limit do not apply on this path.
             If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
-                Return VMLK.Where(Function(x) x.DepartmentModel.ID.ToString = LKFilter)
+                Return VMLK.Where(Function(x) x.LKDepartmentModel.ID.ToString = LKFilter)
             End If
 
             Try
@@ -66,7 +66,7 @@ Public Class LKDepartmentViewModelCollection
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
         ' An ID not present in the loaded list is ignored.
-        Dim x As LKDepartmentViewModel = VMLK.Where(Function(z) z.DepartmentModel.ID = ID).FirstOrDefault
+        Dim x As LKDepartmentViewModel = VMLK.Where(Function(z) z.LKDepartmentModel.ID = ID).FirstOrDefault
         If x IsNot Nothing Then x.LookupChanged("")
     End Sub
 
@@ -97,7 +97,7 @@ Public Class LKDepartmentViewModelCollection
         If Index = -1 Then
             ' Index -1 selects the user's own department within the filtered list. If it is
             ' absent, Nothing is passed as the current item.
-            Await Me.SetCurrentLKViewModelAsync(Me.VMFilteredLK.Where(Function(z) z.DepartmentModel.ID = XperiosApp.Department).FirstOrDefault)
+            Await Me.SetCurrentLKViewModelAsync(Me.VMFilteredLK.Where(Function(z) z.LKDepartmentModel.ID = XperiosApp.Department).FirstOrDefault)
         Else
             Await Me.SetCurrentLKViewModelAsync(Me.VMFilteredLK(Index))
         End If

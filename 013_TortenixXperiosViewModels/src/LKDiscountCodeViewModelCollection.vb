@@ -41,8 +41,8 @@ Public Class LKDiscountCodeViewModelCollection
                     If XperiosViewModel.IncludeArchive Then
                         Return _vmLK.Take(XperiosViewModel.LookupTakeNo)
                     Else
-                        ' An entry counts as archived when its VoidDate has a value.
-                        Return _vmLK.Where(Function(x) Not x.LKDiscountCodeModel.VoidDate.HasValue).Take(XperiosViewModel.LookupTakeNo)
+                        ' An entry counts as archived when its Archive flag is set.
+                        Return _vmLK.Where(Function(x) Not CType(x, LKDiscountCodeViewModel).LKDiscountCodeModel.Archive).Take(XperiosViewModel.LookupTakeNo)
                     End If
                 Else
                     If XperiosViewModel.IncludeArchive Then
@@ -55,7 +55,7 @@ Public Class LKDiscountCodeViewModelCollection
                         Return VMLK.Where(
                             Function(x)
                                 Return (x.DiscountCode.ToLower.StartsWith(LKFilter.ToLower) _
-                                    AndAlso Not x.LKDiscountCodeModel.VoidDate.HasValue)
+                                    AndAlso Not x.LKDiscountCodeModel.Archive)
                             End Function) _
                             .Take(XperiosViewModel.LookupTakeNo)
                     End If

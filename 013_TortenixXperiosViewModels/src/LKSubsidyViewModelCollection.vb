@@ -28,7 +28,7 @@ Public Class LKSubsidyViewModelCollection
                     Else
                         ' Archived items are removed before Take, so they never use up any of
                         ' the LookupTakeNo slots.
-                        Return lList.Where(Function(lvItem) lvItem.SubsidyModel.Archive = False).Take(XperiosViewModel.LookupTakeNo)
+                        Return lList.Where(Function(lvItem) lvItem.LKSubsidyModel.Archive = False).Take(XperiosViewModel.LookupTakeNo)
                     End If
                 Else
                     ' With no list from GetFilteredLKList, the filter falls back to a
@@ -36,7 +36,7 @@ Public Class LKSubsidyViewModelCollection
                     If XperiosViewModel.IncludeArchive Then
                         Return VMLK.Where(Function(x) x.SubsidyDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(XperiosViewModel.LookupTakeNo)
                     Else
-                        Return VMLK.Where(Function(x) x.SubsidyDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso x.SubsidyModel.Archive = False).Take(XperiosViewModel.LookupTakeNo)
+                        Return VMLK.Where(Function(x) x.SubsidyDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso x.LKSubsidyModel.Archive = False).Take(XperiosViewModel.LookupTakeNo)
                     End If
                 End If
             Catch ex As Exception
@@ -68,7 +68,7 @@ Public Class LKSubsidyViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        VMLK.Where(Function(x) x.LKSubsidyModel.PK_SubsidyId = ID).FirstOrDefault.LookupChanged("")
+        VMLK.Where(Function(x) x.LKSubsidyModel.Subsidy = ID).FirstOrDefault.LookupChanged("")
     End Sub
 
 #End Region
@@ -96,7 +96,7 @@ Public Class LKSubsidyViewModelCollection
     Public Overrides Async Function SetSelectedAsync(Index As Integer) As Task
         If Index = -1 Then
             ' Picks the first filtered item flagged IsSelected, or Nothing if none is flagged.
-            Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.LKSubsidyModel.IsSelected = True).FirstOrDefault)
+            Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.ShowItem = True).FirstOrDefault)
         Else
             ' Index counts positions in the filtered, capped sequence, not in VMLK.
             Await SetCurrentLKViewModelAsync(VMFilteredLK(Index))

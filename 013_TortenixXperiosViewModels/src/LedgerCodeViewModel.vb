@@ -95,7 +95,7 @@ Partial Public Class LedgerCodeViewModel
             Return response.ToServerReplyContext
         Catch ex As Exception
             ' Any exception inside the load becomes a failed reply instead of being thrown.
-            Return New ServerReplyContext(ex)
+            Return New ServerReplyContext With {.Success = False, .ErrorContext = New ErrorContext(ex, "")}
         End Try
     End Function
 
@@ -123,7 +123,7 @@ Partial Public Class LedgerCodeViewModel
 
             Return New ServerReplyContext
         Catch ex As Exception
-            Return New ServerReplyContext(ex)
+            Return New ServerReplyContext With {.Success = False, .ErrorContext = New ErrorContext(ex, "")}
         End Try
     End Function
 
@@ -220,7 +220,7 @@ Partial Public Class LedgerCodeViewModel
                         If LKLedgerCodeViewModelCollection IsNot Nothing AndAlso LKLedgerCodeViewModelCollection.VMLK IsNot Nothing Then
                             ' An edited record replaces the model of the row with the same key. If
                             ' no row matches, the list is left unchanged.
-                            Dim oldRecord = LKLedgerCodeViewModelCollection.VMLK.Where(Function(r) r.LedgerCodeModel.IsKey(ItemModel)).FirstOrDefault
+                            Dim oldRecord = LKLedgerCodeViewModelCollection.VMLK.Where(Function(r) r.LKLedgerCodeModel.LedgerCode = ItemModel.LedgerCode).FirstOrDefault
                             If oldRecord IsNot Nothing Then oldRecord.LKLedgerCodeModel = LK
                         End If
                     End If
@@ -249,7 +249,7 @@ Partial Public Class LedgerCodeViewModel
     ''' This matches a lookup row to the loaded record by key.
     ''' </summary>
     Private Function CurrentVM(ByVal VM As LKLedgerCodeViewModel) As Boolean
-        Return VM.LedgerCodeModel.IsKey(Me.ItemModel)
+        Return VM.LKLedgerCodeModel.LedgerCode = Me.ItemModel.LedgerCode
     End Function
     ''' <summary>
     ''' This method is used to send updates for the linked data to the LK table via WCF
