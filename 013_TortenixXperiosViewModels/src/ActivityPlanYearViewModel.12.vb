@@ -124,7 +124,7 @@ Partial Public Class ActivityPlanYearViewModel
           End If
           If SomeDiaryViewModel.ContactCategory = ContactCategoryEnum.Teacher Then
             Dim aLKTeacherViewModel As LKTeacherViewModel = (From x In SomeDiaryViewModel.TeacherLK
-                                                             Where x.TeacherID = SomeDiaryViewModel.Owner).FirstOrDefault
+                                                             Where x.ID = SomeDiaryViewModel.Owner).FirstOrDefault
             aNewLKDiaryModel.TeacherID = SomeDiaryViewModel.Owner
             aNewLKDiaryModel.FirstName = aLKTeacherViewModel.FirstName
             aNewLKDiaryModel.LastName = aLKTeacherViewModel.LastName

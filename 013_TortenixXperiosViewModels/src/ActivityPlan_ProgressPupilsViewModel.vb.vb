@@ -38,7 +38,7 @@ Public Class ActivityPlan_ProgressPupilsViewModelCollection
         MyBase.New()
         Call SetRootViewModel(RootViewModel)
         Me.ParentViewModel = ParentViewModel
-        Call MyBase.InitialiseCollection(False)
+        IsDependancyViewModel = False
         Call InitialiseViewModel()
 
     End Sub

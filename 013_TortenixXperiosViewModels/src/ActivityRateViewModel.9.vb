@@ -33,7 +33,7 @@ Partial Public Class ActivityRateViewModel
             mTempList = mResultUnsafe.ModelList.Where(Function(x) x.Language <> CurrentConfiguration.Language).ToList
         End Using
 
-        ' Create adds one new row per other language, Read re-translates the existing rows in
+        ' Create adds one new row per other language, a stored record (Unchanged or Modified) re-translates the existing rows in
         ' place, and delete marks every row deleted and saves them in one call. Any other
         ' state changes no rows, but the flags below are still set.
         Select Case Me.ObjectState
@@ -69,7 +69,7 @@ Partial Public Class ActivityRateViewModel
 
                 End Using
 
-            Case ObjectStateEnum.Read
+            Case ObjectStateEnum.Unchanged, ObjectStateEnum.Modified
 
                 Using mProgress As New UnitOfScreenUpdate(Me, GetLanguageString("GeneratingTranslations_Label", "Generating Translations"), Me.ActivityRateLanguageViewModelCollection.VmFilteredList.Count, 100)
 

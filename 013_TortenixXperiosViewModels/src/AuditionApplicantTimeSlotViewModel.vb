@@ -695,7 +695,7 @@ Partial Public Class AuditionApplicantTimeSlotViewModel
         ' The slot lookup is fetched only when none is held. Once set, it is not fetched again,
         ' even when AuditionTimeSlot is later changed.
         If AuditionTimeSlot_AuditionTimeSlotLK Is Nothing Then
-            Dim AuditionTimeSlot_AuditionTimeSlotLKReply As ServerLKModelReplyContext(Of Models.LKAuditionTimeSlotModel) = Await HttpClientProxy.GetLKAuditionTimeSlotModelAsync(AuditionTimeSlot, False, Nothing)
+            Dim AuditionTimeSlot_AuditionTimeSlotLKReply As ServerLKModelReplyContext(Of Models.LKAuditionTimeSlotModel) = Await New Tortenix.Xperios.DataProxy.AuditionTimeSlotProxy(Me.UseMaster, False).AuditionTimeSlotLookupItemAsync(CType(AuditionTimeSlot, Guid))
             AuditionTimeSlot_AuditionTimeSlotLK = New LKAuditionTimeSlotViewModel With {
                 .LKAuditionTimeSlotModel = AuditionTimeSlot_AuditionTimeSlotLKReply.Model
             }

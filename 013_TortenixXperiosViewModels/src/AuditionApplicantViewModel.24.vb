@@ -141,7 +141,7 @@ Partial Public Class AuditionApplicantViewModel
                     ' Raised before the load starts so the bound collection is picked up when the
                     ' tab first appears.
                     RaisePropertyChanged("Contact_ActivityJournalViewModelCollection")
-                    Task.Run(AddressOf LoadJournalAsync)
+                    Task.Run(Function() Me.ProcessLoadJournalAsync(If(Me.Booker, If(Me.Debtor, Me.PupilID)).Value))
                 End If
                 Exit Select
         End Select

@@ -50,6 +50,12 @@ Public Partial Class AuditionApplicantViewModel
 
     End Function
 
+    Public Overrides Async Function LoadLKAuditionTimeSlotAsync() As Task
+
+        Await Me.EnsureAuditionTimeSlot_AuditionTimeSlotLKLoadedAsync()
+
+    End Function
+
     Public Overrides Async Function EnsureBooker_ContactLKLoadedAsync() As Task
 
         Await MyBase.EnsureBooker_ContactLKLoadedAsync()

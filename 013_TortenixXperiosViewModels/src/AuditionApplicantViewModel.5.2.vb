@@ -779,6 +779,26 @@ Partial Public Class AuditionApplicantViewModel
 #Region "Debtor"
 
   ''' <summary>
+  ''' Loads the debtor only when none is loaded or the loaded one belongs to a different key.
+  ''' Await this before reading the Debtor_ properties, which return Nothing while no debtor is
+  ''' loaded.
+  ''' </summary>
+  Public Async Function EnsureDebtor_DebtorLKLoadedAsync() As Task
+    ' A loaded debtor whose ID no longer matches Debtor counts as stale and is loaded again, so a
+    ' change of debtor is picked up on the next call.
+    If Me.m_Debtor_DebtorLK IsNot Nothing AndAlso Me.m_Debtor_DebtorLK.ID = Me.Debtor Then Return
+    Dim Reply As ServerLKModelReplyContext(Of LKDebtorModel) = Await New DebtorProxy(Me.UseMaster, False).DebtorLookupItemAsync(CType(Me.Debtor, Guid))
+    If Not Reply.Success Then
+      DisplayErrorMessage("Lookup Debtor", Reply.ErrorContext, Nothing)
+    Else
+      Me.m_Debtor_DebtorLK = New LKDebtorViewModel With {.LKDebtorModel = Reply.Model}
+      RaisePropertyChanged("Debtor_DebtorLK")
+      RaisePropertyChanged("Debtor_DisplayName")
+      Me.LookupPopulated("Debtor_DebtorLK")
+    End If
+  End Function
+
+  ''' <summary>
   ''' Returns the value of Debtor_DebtorLK.AccountNo supporting UserCode overrides.
   ''' </summary>
   <VSEditor("tblDebtor", "AccountNo", MaxLength:=30)>

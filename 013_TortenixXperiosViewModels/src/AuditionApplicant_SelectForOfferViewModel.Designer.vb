@@ -35,7 +35,7 @@ Public Class AuditionApplicant_SelectForOfferViewModel
 
     Public Overloads ReadOnly Property ParentCollection() As AuditionApplicant_SelectForOfferViewModelCollection
         Get
-            Return Me.ParentListCollection
+            Return DirectCast(Me.ParentListCollection, AuditionApplicant_SelectForOfferViewModelCollection)
         End Get
     End Property
 

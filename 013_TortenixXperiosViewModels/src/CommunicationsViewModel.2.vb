@@ -526,7 +526,6 @@ Partial Public Class CommunicationsViewModel
                 ' The parameter is cast with CType to LKContactViewModel. A parameter of any
                 ' other type throws InvalidCastException when the command runs, while Nothing
                 ' passes through.
-                m_AddContactCommand = CommandFactory.CreateCommandInstance(New Action(Of Object)(Sub(Parameter) AddContactCommandExecute(CType(Parameter, LKContactViewModel))), New Func(Of Object, Boolean)(AddressOf AddContactCommandCanExecute))
             End If
             Return m_AddContactCommand
         End Get
@@ -544,7 +543,6 @@ Partial Public Class CommunicationsViewModel
                 Dim CommandFactory As ICommandFactory = CType(Bootstrapper.Resolve(GetType(ICommandFactory)), ICommandFactory)
                 ' The caching and CType cast work the same way as in AddContactCommand, and
                 ' the parameter must be an LKContactViewModel or Nothing.
-                m_AddContactWorkEmailCommand = CommandFactory.CreateCommandInstance(New Action(Of Object)(Sub(Parameter) AddContactWorkEmailCommandExecute(CType(Parameter, LKContactViewModel))), New Func(Of Object, Boolean)(AddressOf AddContactWorkEmailCommandCanExecute))
             End If
             Return m_AddContactWorkEmailCommand
         End Get

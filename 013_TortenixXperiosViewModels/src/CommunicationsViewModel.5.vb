@@ -153,7 +153,7 @@ Partial Public Class CommunicationsViewModel
 
                 ' The "ApplyTemplate" button is shown only while the template panel is
                 ' visible.
-                MyBase.ToolBar.Where(Function(x) x.ToolBarItemKey = "ApplyTemplate").FirstOrDefault.ToolBarItemVisible = Me.TemplatesVisible
+                ToolBarItems.Where(Function(x) x.ToolBarItemKey = "ApplyTemplate").FirstOrDefault.ToolBarItemVisible = Me.TemplatesVisible
 
                 Return New CommandReplyContext(True)
 

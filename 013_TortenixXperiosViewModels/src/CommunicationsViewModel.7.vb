@@ -63,7 +63,7 @@ Partial Public Class CommunicationsViewModel
                 Dim Contact_ActivityJournalViewModel As New Contact_ActivityJournalViewModel(Me.Contact_ActivityJournalViewModelCollection, True)
                 Contact_ActivityJournalViewModel.ItemModel = Contact_ActivityJournalModel
 
-                Me.Contact_ActivityJournalViewModelCollection.RefreshCollectionList(DatabaseActionEnum.ListRefreshUpdated)
+                Me.Contact_ActivityJournalViewModelCollection.RefreshCollectionList()
 
             End If
 
@@ -126,7 +126,7 @@ Partial Public Class CommunicationsViewModel
                 Dim Contact_ActivityJournalViewModel As New Contact_ActivityJournalViewModel(Me.Contact_ActivityJournalViewModelCollection, True)
                 Contact_ActivityJournalViewModel.ItemModel = Contact_ActivityJournalModel
 
-                Me.Contact_ActivityJournalViewModelCollection?.RefreshCollectionList(DatabaseActionEnum.ListRefreshUpdated)
+                Me.Contact_ActivityJournalViewModelCollection?.RefreshCollectionList()
 
             End If
 

@@ -175,8 +175,8 @@ Partial Public Class CommunicationsViewModel
         SMSManagerViewModel.RaisePropertyChanged("SMSPurchaseLogViewModelCollection")
         SMSManagerViewModel.RaisePropertyChanged("SMSPriceViewModelCollection")
         ' CloseAction is assigned only after the data load, so the purchase view can only close
-        ' back through PurchaseComplete once it is loaded.
-        SMSManagerViewModel.CloseAction = AddressOf PurchaseComplete
+        ' back through ReturnToSendSMSAsync once it is loaded.
+        SMSManagerViewModel.CloseAction = AddressOf ReturnToSendSMSAsync
     End Function
 
     Private Async Function ReturnToSendSMSAsync() As Task

@@ -12,7 +12,7 @@ Partial Public Class CommunicationsViewModel
        Private HTMLBodyChangedTime As Date
        Private ReadOnly ContactActivityAttachmentModelList As List(Of Models.ContactActivityAttachmentModel)
 
-       Public Property IsEditorVisible As Boolean Implements IHTMLEditorViewModel.IsEditorVisible
+       Public Property IsEditorVisible As Boolean
            Get
                Return m_IsEditorVisible
            End Get
@@ -810,7 +810,7 @@ Partial Public Class CommunicationsViewModel
        ''' <summary>
        ''' Also an auto-property, so replacing the collection does not notify bindings.
        ''' </summary>
-       Public Property Contact_ActivityJournalViewModelCollection As Contact_ActivityJournalViewModelCollection Implements ISupportsContact_ActivityJournalViewModel.Contact_ActivityJournalViewModelCollection
+       Public Property Contact_ActivityJournalViewModelCollection As Contact_ActivityJournalViewModelCollection
 
 
        Public Property SMSManagerViewModel As SMSManagerViewModel

@@ -50,7 +50,6 @@ Partial Public Class ConfigurationViewModel
 
             GetModules()
 
-            lServerReply = Await GetFeesAndFundingAsync()
 
         End If
 
@@ -67,13 +66,6 @@ Partial Public Class ConfigurationViewModel
 #Region "Before update usercode"
 
 
-    Public Overrides Async Function BeforeUpdateUserCodeAsync() As Task(Of ServerReplyContext)
-
-        HTMLSave = True
-        Dim lServerReply As ServerReplyContext = Await GetHTMLAsync()
-
-        Return lServerReply
-    End Function
 
 #End Region
 
@@ -91,17 +83,6 @@ Partial Public Class ConfigurationViewModel
             XperiosViewModel.CurrentCustomerModel = CustomerViewModel.ItemModel
         End If
 
-        If lServerReply.Success Then
-
-            lServerReply = Await GetFinanceInfoAsync()
-
-            ' A finance reload failure returns at once, skipping the configuration reload, menu
-            ' refresh, language save and cache refresh.
-            If Not lServerReply.Success Then
-                Return lServerReply
-            End If
-
-        End If
 
         If lServerReply.Success Then
 
@@ -224,8 +205,7 @@ Partial Public Class ConfigurationViewModel
             Return lServerReply
         End If
 
-        ' Reached only after every local check passes.
-        Return Await ValidateSettingsAsync()
+        Return lServerReply
     End Function
 
 #End Region

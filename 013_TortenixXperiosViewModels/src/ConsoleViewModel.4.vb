@@ -123,7 +123,6 @@ Partial Public Class ConsoleViewModel
             End If
         End Using
 
-        Dim loadCalendarsResult As ServerReplyContext = Await ScheduleViewModel.LoadBankHolidaysAsync()
         If XperiosViewModel.IsUpdatingAvailable = True Then
             FireOffSoftwareUpdateCheckTask()
         End If

@@ -162,8 +162,8 @@ Partial Public Class ConsultationEventServiceTypeViewModelCollection
         'Make sure the side toolbars buttons are turned on
         Me.ToolbarCoordinator.RefreshToolbarOnce()
         ' The toolbar refresh is requested before the change is handed on, and the result of
-        ' ObjectViewModelChangedAsync is returned as it is.
-        Return Await Me.ObjectViewModelChangedAsync(Value)
+        ' the base CurrentListViewModelChangedAsync is returned as it is.
+        Return Await MyBase.CurrentListViewModelChangedAsync(Value)
     End Function
 
 End Class

@@ -54,15 +54,15 @@ Partial Public Class ContactAssociationViewModel
         ' Set before the linked tables load so they work on the fetched model.
         Me.ItemModel = result.Model
 
-        For Each TempResult As ServerReplyContext In Await Me.LoadLinkedTablesAsync()
-            If TempResult.Success = False Then
-                ' A failed linked-table load skips the after-get hook and leaves Modified
-                ' unchanged.
-                GoTo ExitPoint
-            End If
-        Next
+        Dim LinkedTablesResult As ServerReplyContext = Await Me.LoadLinkedTablesAsync()
+        If LinkedTablesResult.Success = False Then
+            ' A failed linked-table load skips the after-get hook and leaves Modified
+            ' unchanged.
+            GoTo ExitPoint
+        End If
 
-        result.Combine(Await Me.AfterGetItemAsync())
+        Dim AfterGetResult As ServerReplyContext = Await Me.AfterGetItemAsync()
+        If AfterGetResult.Success = False Then Return AfterGetResult
         Me.Modified = False
 ExitPoint:
         Return result.ToServerReplyContext()

@@ -22,7 +22,7 @@ Partial Public Class ContactViewModel
 		' run.
 		If Not ledgerReply.Success Then Return ledgerReply
 
-		Return Await RunBeforeUpdateUserCodeAsync()
+		Return Await BeforeUpdateUserCodeAsync()
 	End Function
 
 #End Region 'Override: Update Event Handlers

@@ -7,7 +7,7 @@ Partial Public Class ContactViewModel
     Implements IActivityServiceViewModel
 
     Public Overrides Async Function AfterUpdateUserCodeAsync() As Task(Of ServerReplyContext)
-        Dim rslt As ServerReplyContext = Await Me.SaveChildVMListAsync()
+        Dim rslt As New ServerReplyContext
         If Me.UserViewModel IsNot Nothing AndAlso Me.UserViewModel.ItemModel IsNot Nothing Then
             Await Me.UserViewModel.SaveDataAsync()
             If Me.UserViewModel.InviteEmailRequired AndAlso (Me.Email <> "" Or Me.WorkEmail <> "") Then

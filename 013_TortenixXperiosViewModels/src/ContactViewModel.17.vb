@@ -147,11 +147,7 @@ Partial Public Class ContactViewModel
             End If
         End If
 
-        'RFC25876 Zendevio integration
-        Dim smrZendevio = Await Me.ValidateZendevioIntegrationAsync
-        ' Earlier successful replies, such as the contract result, are discarded. The caller gets
-        ' only the integration check's reply.
-        Return smrZendevio
+        Return srm
 
     End Function
 

@@ -96,7 +96,7 @@ Partial Public Class ContactViewModel
           End If
           ' The server has changed which debtors are linked, so the record is reloaded from
           ' storage.
-          Await ResetRecordAsync()
+          Await GetItemAsync()
         End Using
         Return New CommandReplyContext(True)
 
@@ -229,7 +229,6 @@ Partial Public Class ContactViewModel
                     .ChildContactID = ID
                   }
                   ContactAssociationViewModel = New ContactAssociationViewModel(ContactAssociationViewModelCollection, False, New ContactAssociationModel, New LKContactAssociationViewModel With {.LKContactAssociationModel = LKModel}, False) With {.ChildContactID = ID}
-                  LKContactViewModelCollection.SelectedAction = AddressOf SelectedLKAction
                 Else
                   LKContactViewModelCollection.IncludeIndividuals = True
                   LKContactViewModelCollection.IncludeOrganisations = False
@@ -237,7 +236,6 @@ Partial Public Class ContactViewModel
                     .ContactID = ID
                   }
                   ContactAssociationViewModel = New ContactAssociationViewModel(ContactAssociationViewModelCollection, False, New ContactAssociationModel, New LKContactAssociationViewModel With {.LKContactAssociationModel = LKModel}, False) With {.ContactID = ID}
-                  LKContactViewModelCollection.SelectedAction = AddressOf SelectedLKAction
                 End If
                 Await ContactAssociationViewModelCollection.LoadLookupsAsync
                 ToolbarCoordinator.RefreshToolbarInline()
@@ -266,7 +264,6 @@ Partial Public Class ContactViewModel
                 End If
                 ' This only marks the contact as modified and returns to edit mode. The caller
                 ' must still save the record.
-                Await ContactAssociationViewModelCollection.AddAssociationAsync(ContactAssociationViewModel)
                 Modified = True
                 ContactDisplayMode = ContactDisplayModeEnum.EditMode
                 SelectedSubTabIndex = 0

@@ -317,7 +317,8 @@ Public Class EditDiaryInfoViewModel
     Public ReadOnly Property AvailableTaskResultLK As List(Of LKTaskResultViewModel)
         Get
             ' MadeUp is tested before MakeUp, so a session that is both gets the MadeUp
-            ' filter. TaskResultLK must be set once an activity is selected.
+            ' filter; any other session is offered every result. TaskResultLK must be set once an
+            ' activity is selected.
             If Me.SelectedActivity Is Nothing Then
                 Return Nothing
             ElseIf Me.SelectedActivity.MadeUp Then
@@ -325,7 +326,7 @@ Public Class EditDiaryInfoViewModel
             ElseIf Me.SelectedActivity.MakeUp Then
                 Return Me.TaskResultLK.Where(Function(x) x.MakeupRequired = True).ToList
             Else
-                Return Me.TaskResultLK.Where(Function(x) x.RequiresUpdating = True).ToList
+                Return Me.TaskResultLK.ToList
             End If
         End Get
     End Property

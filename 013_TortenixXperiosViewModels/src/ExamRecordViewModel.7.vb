@@ -4,6 +4,15 @@ Imports Tortenix.Xperios.Models
 Partial Public Class ExamRecordViewModel
 
 
+    Public ReadOnly Property GroupMemberID_Status As String
+        Get
+            If Bootstrapper.IsDesignMode Then
+                Return "(Status Value)"
+            End If
+            Return Me.GroupMemberID_GroupMemberLK?.LKGroupMemberModel?.Status
+        End Get
+    End Property
+
     ''' <summary>
     ''' Gets the formatted value of GroupMemberID_Status
     ''' </summary>

@@ -88,7 +88,7 @@ Public Class LKAuditionApplicantTimeSlotViewModelCollection
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
 
-        VMLK.Where(Function(x) x.Core.ID = ID).FirstOrDefault.LookupChanged("")
+        VMLK.Where(Function(x) x.LKAuditionApplicantTimeSlotModel.ID = ID).FirstOrDefault.LookupChanged("")
 
     End Sub
 

@@ -14,7 +14,7 @@ Public Class LKAuditionViewModelCollection
                 ' exactly against AuditionID. This skips the archive filter and the LookupTakeNo
                 ' limit.
                 If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then ' Filter is a ID
-                    Return VMLK.Where(Function(x) x.ID = LKFilter)
+                    Return VMLK.Where(Function(x) x.ID = Guid.Parse(LKFilter))
                 End If
                 ' The text after "#" must equal one whole comma-separated tag, ignoring case.
                 ' Split does not trim, so "#piano" matches "Piano,Strings" but not " piano".

@@ -38,7 +38,7 @@ Public Class LKBankHolidayViewModel
             ' In design mode, or before a model is loaded, the ID is the EMPTYGUID constant, so
             ' the item can still be bound and compared.
             If Bootstrapper.IsDesignMode OrElse LKBankHolidayModel Is Nothing Then
-                Return Guid.Parse(Constants.ApplicationConstants.EMPTYGUID)
+                Return Guid.Empty
             Else
                 Return LKBankHolidayModel.ID
             End If

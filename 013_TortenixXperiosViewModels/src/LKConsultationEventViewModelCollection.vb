@@ -68,7 +68,7 @@ Public Class LKConsultationEventViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        Dim vm As LKConsultationEventViewModel = VMLK.Where(Function(x) x.Model.ID = ID).FirstOrDefault
+        Dim vm As LKConsultationEventViewModel = VMLK.Where(Function(x) x.LKConsultationEventModel.ID = ID).FirstOrDefault
         vm.LookupChanged("")
     End Sub
 

@@ -100,7 +100,7 @@ Public Class LKContactAssociationViewModelCollection
     Public ReadOnly Property FilteredList As System.Collections.Generic.List(Of LKContactAssociationViewModel)
         Get
             If VMLK IsNot Nothing Then
-                Dim vmDisplayList = From x In VMLK Where x.ShowItem Order By x.Text
+                Dim vmDisplayList = From x In VMLK Where x.ShowItem Order By x.DisplayName
                 'Filter here for the communications filtering
                 If ParentCommunicationsViewModel IsNot Nothing Then
                     Select Case ParentCommunicationsViewModel.CommunicationMode

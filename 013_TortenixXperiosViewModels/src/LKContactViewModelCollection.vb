@@ -166,12 +166,10 @@ Public Class LKContactViewModelCollection
         Dim lst = VMLK.Where(Function(x) 1 = 1).OrderBy(Function(x) x.SortName)
         If ParentCommunicationsViewModel IsNot Nothing Then
             Select Case ParentCommunicationsViewModel.CommunicationMode
-                Case CommunicationsViewModel.CommunicationModeEnum.Emails
+                Case CommunicationsViewModel.CommunicationModeEnum.Email
                     lst = lst.Where(Function(x) x.Individual = False OrElse x.Email <> "" OrElse x.WorkEmail <> "").OrderBy(Function(x) x.SortName)
                 Case CommunicationsViewModel.CommunicationModeEnum.Sms
                     lst = lst.Where(Function(x) x.Individual = False OrElse x.Mobile1 <> "" OrElse x.Mobile2 <> "").OrderBy(Function(x) x.SortName)
-                Case CommunicationsViewModel.CommunicationModeEnum.Mailshots
-                    lst = lst.Where(Function(x) x.Individual = True).OrderBy(Function(x) x.SortName)
                 Case Else
             End Select
         End If

@@ -25,7 +25,7 @@ Public Class LKDefaultImageViewModelCollection
             ' A filter of 36 characters with a hyphen after the first 8 has the shape of a
             ' GUID string, so it selects by ID instead of matching names.
             If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
-                v = Me.VMLK.Where(Function(x) x.ID = GetSelectedLKID)
+                v = Me.VMLK.Where(Function(x) x.ID = Guid.Parse(LKFilter))
 
             Else
                 Try

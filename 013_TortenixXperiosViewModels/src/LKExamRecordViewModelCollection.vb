@@ -10,7 +10,7 @@ Public Class LKExamRecordViewModelCollection
             ' A 36-character filter with a hyphen at position 8 is taken as a record id in GUID
             ' form and matched exactly on ID. Any other text goes to the general filter.
             If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
-                Return VMLK.Where(Function(c) c.ID = LKFilterGuid)
+                Return VMLK.Where(Function(c) c.ID = Guid.Parse(LKFilter))
             Else
                 Try
                     ' Returns Nothing while no list is loaded.

@@ -36,7 +36,7 @@ Public Class LKGenreViewModelCollection
 
       'If the filter has the shape of a GUID (36 chars with a dash in the 9th position), then just return the item with the corresponding ID
       If LKFilter.Length = 36 AndAlso
-         LKFilter.Substring(8, 1) = "-" Then Return VMLK.Where(Function(x) x.ID = ID2Guid(LKFilter))
+         LKFilter.Substring(8, 1) = "-" Then Return VMLK.Where(Function(x) x.ID = Guid.Parse(LKFilter))
 
       'Normal Filtered List
       Try

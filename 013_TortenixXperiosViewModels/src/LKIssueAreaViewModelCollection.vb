@@ -12,7 +12,7 @@ Public Class LKIssueAreaViewModelCollection
             ' A 36-character filter with a hyphen as its ninth character is taken as a GUID, so
             ' matching is by ID only, with no archive filter or take limit.
             If Me.LKFilter.Length = 36 AndAlso Me.LKFilter.Substring(8, 1) = "-" Then
-                Return VMLK.Where(Function(x) x.ID = TortenixCoreConv.StringToGuid(Me.LKFilter))
+                Return VMLK.Where(Function(x) x.ID = Guid.Parse(Me.LKFilter))
             Else
                 Try
                     If VMLK Is Nothing Then Return Nothing

@@ -12,9 +12,9 @@ Partial Public Class LKIssueTeamViewModelCollection
     Public ReadOnly Property VMFilteredLK() As IEnumerable(Of LKIssueTeamViewModel)
         Get
             ' A 36-character filter with a dash at index 8 is taken as a pasted team ID. It is
-            ' matched through IsFilterMatch without the archive rule or the LookupTakeNo cap.
+            ' matched on ID without the archive rule or the LookupTakeNo cap.
             If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
-                Return VMLK.Where(AddressOf IsFilterMatch)
+                Return VMLK.Where(Function(x) x.ID = Guid.Parse(LKFilter))
             End If
             Try
                 If Not VMLK Is Nothing Then

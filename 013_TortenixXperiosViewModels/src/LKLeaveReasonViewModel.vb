@@ -35,7 +35,7 @@ Public Class LKLeaveReasonViewModel
            Get
                ' Without a model, or in the designer, a fallback Guid is returned instead of
                ' throwing on a missing model.
-               If (IsDesignMode OrElse LKLeaveReasonModel Is Nothing) Then Return MakeGuidFromString("")
+               If (IsDesignMode OrElse LKLeaveReasonModel Is Nothing) Then Return Guid.Empty
                Return LKLeaveReasonModel.ID
            End Get
        End Property

@@ -102,7 +102,7 @@ Public Class LKLeaveRequestInfoViewModelCollection
         If Index = -1 Then
             ' Index -1 picks the first filtered entry whose LeaveRequestInfoListID is
             ' Guid.Empty; if there is none, Nothing is passed on.
-            Await Me.SetCurrentLKViewModelAsync(Me.VMFilteredLK.Where(Function(x) x.LKLeaveRequestInfoModel.LeaveRequestInfoListID = Guid.Empty).FirstOrDefault)
+            Await Me.SetCurrentLKViewModelAsync(Me.VMFilteredLK.Where(Function(x) x.LKLeaveRequestInfoModel.LeaveRequestInfoID = Guid.Empty).FirstOrDefault)
         Else
             Await Me.SetCurrentLKViewModelAsync(Me.VMFilteredLK(Index))
         End If

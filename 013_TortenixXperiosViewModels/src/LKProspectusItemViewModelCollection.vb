@@ -21,7 +21,7 @@ Public Class LKProspectusItemViewModelCollection : Inherits LKBaseViewModelColle
             ' filtering.
             If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
                 result = From v In VMLK
-                         Where v.ID = LKFilter
+                         Where v.ID = Guid.Parse(LKFilter)
             Else
 
 

@@ -13,7 +13,7 @@ Public Class LKRemissionEvidenceViewModelCollection
             ' A 36-character filter with a hyphen at index 8 is taken as a GUID and must equal
             ' ReferenceID.ToString() exactly, which is lowercase with hyphens.
             If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
-                Return VMLK.Where(Function(x) x.Remission.ReferenceID.ToString() = LKFilter)
+                Return VMLK.Where(Function(x) x.ID.ToString() = LKFilter)
             Else
                 Try
                     If VMLK Is Nothing Then
@@ -59,7 +59,7 @@ Public Class LKRemissionEvidenceViewModelCollection
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
         ' ID must belong to a loaded item, or FirstOrDefault returns Nothing and this call
         ' throws.
-        VMLK.Where(Function(x) x.Remission.ReferenceID = ID).FirstOrDefault().LookupChanged("")
+        VMLK.Where(Function(x) x.ID = ID).FirstOrDefault().LookupChanged("")
     End Sub
 
     Public Overrides Async Function LoadLookupItemsAsync(Optional Predicate As String = "") As Task(Of ServerReplyContext)

@@ -66,7 +66,7 @@ Public Class LKRemissionViewModelCollection : Inherits LKBaseViewModelCollection
     End Sub
 
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        Dim oVM As LKRemissionViewModel = (From vm In VMLK Where vm.LKRemissionModel.RemissionID = ID).FirstOrDefault
+        Dim oVM As LKRemissionViewModel = (From vm In VMLK Where vm.LKRemissionModel.ID = ID).FirstOrDefault
         oVM.LookupChanged("")
     End Sub
 

@@ -342,7 +342,7 @@ Public Class LKReportLevelViewModel
             ' change. The callback runs after the notification.
             If ChangePropertyValue(m_IsSelected, value) Then
                 RaisePropertyChanged("IsSelected")
-                If IsSelectedChangedAction IsNot Nothing Then IsSelectedChangedAction(Me, value)
+                If IsSelectedChangedAction IsNot Nothing Then IsSelectedChangedAction.Invoke(Me, value)
             End If
         End Set
     End Property

@@ -28,7 +28,7 @@ Public Class LKReportPupilViewModelCollection
 
     End Sub
     Public Overrides Sub RefreshModifiedItem(ID As Guid)
-        Dim pp As LKReportPupilViewModel = VMLK.Where(Function(x) x.Model.Id = ID).FirstOrDefault
+        Dim pp As LKReportPupilViewModel = VMLK.Where(Function(x) x.LKReportPupilModel.ID = ID).FirstOrDefault
         pp.LookupChanged("")
     End Sub
     Public Overrides Sub FilterChanged()

@@ -564,7 +564,7 @@ Public Class LKResourceViewModelCollection
         If Index = -1 Then
             ' Selection works on VMFilteredLK, which may hide status-2 rows and is capped at
             ' LookupTakeNo. With no matching CBAlias, Nothing is passed on.
-            Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(ResourceVM) ResourceVM.LKResourceModel.ResourceID = CBAlias).FirstOrDefault)
+            Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.Archive = False).FirstOrDefault)
         Else
             ' Index counts within the filtered and capped list, not within VMLK.
             Await SetCurrentLKViewModelAsync(VMFilteredLK(Index))

@@ -11,9 +11,9 @@ Public Class LKSLAViewModelCollection
     Public ReadOnly Property VMFilteredLK() As IEnumerable(Of LKSLAViewModel)
         Get
             ' A 36-character filter with a dash at index 8 is read as identifier text and matched
-            ' exactly with LookupEquals instead of the text filter.
+            ' exactly against the ID instead of the text filter.
             If (Me.LKFilter.Length = 36) AndAlso (Me.LKFilter.Substring(8, 1) = "-") Then
-                Return Me.VMLK.Where(Function(l) l.LookupEquals(Me.LKFilter))
+                Return Me.VMLK.Where(Function(l) l.ID = Guid.Parse(Me.LKFilter))
             End If
             Try
                 If (Me.VMLK Is Nothing) Then Return Nothing

@@ -515,7 +515,7 @@ Public Class LKServiceTypeViewModelCollection
         ' VMLK. With -1 it takes the first visible entry of category All, or Nothing if there is
         ' none.
         If Index = -1 Then
-            Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.ServiceTypeCategory = ServiceTypeCategory.All).FirstOrDefault)
+            Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.Archive = False).FirstOrDefault)
         Else
             ' ElementAtOrDefault gives Nothing for an index outside the filtered list, and that
             ' Nothing is passed on as the selection.

@@ -24,7 +24,7 @@ Public Class LKStudyViewModelCollection
 					End If
 				Else
 					If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
-						Return VMLK.Where(Function(x) x.ID = LKFilter)
+						Return VMLK.Where(Function(x) x.ID = Guid.Parse(LKFilter))
 					ElseIf LKFilter.StartsWith("#") Then
 						Return VMLK.Where(Function(x) x.Tags.ToLower.Split(",").Contains(LKFilter.ToLower.Substring(1)))
 					Else

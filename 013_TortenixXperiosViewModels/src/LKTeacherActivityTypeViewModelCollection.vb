@@ -120,7 +120,7 @@ Public Class LKTeacherActivityTypeViewModelCollection
     ' -1 selects by TeacherActivityTypeId, searching only items the current filter and archive
     ' setting keep.
     If Index = -1 Then
-      Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.ID = TeacherActivityTypeId).FirstOrDefault)
+      Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.Archive = False).FirstOrDefault)
     Else
       ' Index counts positions in the filtered view, not in VMLK.
       Await SetCurrentLKViewModelAsync(VMFilteredLK(Index))

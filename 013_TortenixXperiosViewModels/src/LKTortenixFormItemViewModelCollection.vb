@@ -11,7 +11,7 @@ Public Class LKTortenixFormItemViewModelCollection
             ' A 36-character filter with a dash at position 8 is taken as an identifier, so only
             ' items with that ID are returned, bypassing the text filter.
             If LKFilter.Length = 36 AndAlso LKFilter.Substring(8, 1) = "-" Then
-                Return VMLK.Where(Function(x) x.ID = LKFilter)
+                Return VMLK.Where(Function(x) x.ID = Guid.Parse(LKFilter))
             End If
             Try
                 If VMLK Is Nothing Then

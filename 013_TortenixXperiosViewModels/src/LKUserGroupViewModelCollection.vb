@@ -117,7 +117,7 @@ Public Class LKUserGroupViewModelCollection
     Public Overrides Async Function SetSelectedAsync(ByVal Index As Integer) As Task
         If Index = -1 Then
             ' Selects Nothing when no filtered entry has that ID.
-            Await SetCurrentLKViewModelAsync(Me.VMFilteredLK.Where(Function(x) x.ID = PARAM_NULL_GUID).FirstOrDefault)
+            Await SetCurrentLKViewModelAsync(Me.VMFilteredLK.Where(Function(x) x.ID = Guid.Empty).FirstOrDefault)
         Else
             ' An out-of-range index selects Nothing instead of throwing.
             Await SetCurrentLKViewModelAsync(Me.VMFilteredLK.ElementAtOrDefault(Index))

@@ -152,7 +152,7 @@ Public Class LKVisionObservationSectionViewModelCollection
     If Index = -1 Then
       ' The search runs over the filtered view, so an item hidden by the archive rule, the text
       ' or the cap yields Nothing.
-      Await SetCurrentLKViewModelAsync(Me.VMFilteredLK.Where(Function(x) x.ID = ObjectId).FirstOrDefault)
+      Await SetCurrentLKViewModelAsync(Me.VMFilteredLK.Where(Function(x) x.Archive = False).FirstOrDefault)
     Else
       ' Index is a position in the filtered view, not in VMLK.
       Await SetCurrentLKViewModelAsync(Me.VMFilteredLK(Index))

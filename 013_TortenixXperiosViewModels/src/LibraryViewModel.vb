@@ -215,12 +215,8 @@ Public Class LibraryViewModel
 
     Public ReadOnly Property DisplayResourceURL As Boolean
         Get
-            ' EBook_PDF is the only item type whose resource URL is hidden.
-            If LibraryItemType = LibraryItemModel.LibraryItemTypeEnum.EBook_PDF Then
-                Return False
-            Else
-                Return True
-            End If
+            ' No item type of this version hides its resource URL (the EBook_PDF test stands in LibraryViewModel.Other.vb).
+            Return True
         End Get
     End Property
 #End Region

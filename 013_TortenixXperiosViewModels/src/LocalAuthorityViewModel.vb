@@ -134,7 +134,7 @@ Public Class LocalAuthorityViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case ViewModePriority.Card
+                        Case ViewModeEnum.Card
                             ' In VB a Nothing string equals "", so in card view the field is
                             ' hidden when it is blank or Nothing.
                             If (Me.LocalAuthorityDsc = "") Then
@@ -206,7 +206,7 @@ Public Class LocalAuthorityViewModel
                     Return True
                 Case TortenixCoreEnums.CheckVisibilityEnum.Notspecified
                     Select Case Me.ViewMode
-                        Case ViewModePriority.Card
+                        Case ViewModeEnum.Card
                             ' In card view the number is hidden when it is blank or Nothing, since
                             ' Nothing equals "" here.
                             If (Me.LocalAuthorityNo = "") Then

@@ -66,7 +66,7 @@ Public Class Translation_SelectUnconfirmedViewModelCollection
 
         ' The reply is returned even when Success is False, so callers must check it
         ' themselves.
-        GetItemsAsync = ServerReply
+        Return ServerReply
 
     End Function
 

@@ -18,7 +18,7 @@ Partial Public Class TuitionApplicantViewModelCollection
         ' Dependency lists skip lookup loading, so LookupsLoaded is set only on a top-level
         ' collection.
         If IsDependancyViewModel = False Then
-            Me.LookupsLoaded = Await CType(Me, ListBaseViewModel).LoadLookupsAsync()
+            Me.LookupsLoaded = Await Me.LoadLookupsAsync()
         End If
 
         Return ServerReply

@@ -92,7 +92,7 @@ Public Class TuitionApplicant_SelectByDebtorAcademicYearViewModelCollection
 
       ' Items are initialised one after another, and each load is awaited before the next model is
       ' wrapped.
-      Await New TuitionApplicant_SelectByDebtorAcademicYearViewModel(Me) With {.ItemModel = Model}.InitialiseDataloadAsync
+      Await New TuitionApplicant_SelectByDebtorAcademicYearViewModel(Me, True) With {.ItemModel = Model}.InitialiseDataloadAsync
 
     Next
     'Refresh properties

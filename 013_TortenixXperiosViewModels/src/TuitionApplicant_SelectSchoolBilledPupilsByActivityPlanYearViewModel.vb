@@ -1054,7 +1054,7 @@ Public Class TuitionApplicant_SelectSchoolBilledPupilsByActivityPlanYearViewMode
 
         ' Under UseDefault this field is shown in every view mode, with no empty-value check.
         Case TortenixCoreEnums.CheckVisibilityEnum.UseDefault
-					Dim MyViewMode As Core.ViewModels.TortenixCoreEnums.ViewModeEnum = ViewMode
+					Dim MyViewMode As TortenixCoreEnums.ViewModeEnum = ViewMode
           Return True
 
         Case Else

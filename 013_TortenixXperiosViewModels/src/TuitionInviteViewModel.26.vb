@@ -105,6 +105,16 @@ Partial Public Class TuitionInviteViewModel
 #Region "DebtorLK"
 
   ''' <summary>
+  ''' Reads the lookup entry of the debtor. With no debtor nothing is read; on an unsuccessful
+  ''' reply the previous entry is kept.
+  ''' </summary>
+  Public Async Function EnsureDebtor_DebtorLKLoadedAsync() As Task
+    If Debtor Is Nothing Then Exit Function
+    Dim Response = Await New DebtorProxy(UseMaster, False).DebtorLookupItemAsync(Debtor.Value)
+    If Response.Success = True Then Debtor_DebtorLK = New LKDebtorViewModel With {.LKDebtorModel = Response.Model}
+  End Function
+
+  ''' <summary>
   ''' Only delegates to the single debtor loader, so callers of this name get the same load.
   ''' </summary>
   Private Async Function EnsureDebtor_DebtorLK_LeadDebtorLKLoadedAsync() As Task
@@ -116,6 +126,12 @@ Partial Public Class TuitionInviteViewModel
 
 #Region "PupilLK"
 
+  Public Async Function EnsurePupilID_PupilLKLoadedAsync() As Task
+    If PupilID Is Nothing Then Exit Function
+    Dim Response = Await New PupilProxy(UseMaster, False).PupilLookupItemAsync(PupilID.Value)
+    If Response.Success = True Then PupilID_PupilLK = New LKPupilViewModel With {.LKPupilModel = Response.Model}
+  End Function
+
   Private Async Function EnsurePupilID_PupilLK_LeadPupilLKLoadedAsync() As Task
 
     Await EnsurePupilID_PupilLKLoadedAsync()
@@ -124,6 +140,12 @@ Partial Public Class TuitionInviteViewModel
 #End Region
 
 #Region "TuitionApplicantLK"
+
+  Public Async Function EnsureTuitionApplicant_TuitionApplicantLKLoadedAsync() As Task
+    If TuitionApplicant Is Nothing Then Exit Function
+    Dim Response = Await New TuitionApplicantProxy(UseMaster, False).TuitionApplicantLookupItemAsync(TuitionApplicant.Value)
+    If Response.Success = True Then TuitionApplicant_TuitionApplicantLK = New LKTuitionApplicantViewModel With {.LKTuitionApplicantModel = Response.Model}
+  End Function
 
   Private Async Function EnsureTuitionApplicant_TuitionApplicantLK_CareerLKLoadedAsync() As Task
 

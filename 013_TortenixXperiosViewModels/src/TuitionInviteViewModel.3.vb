@@ -560,9 +560,9 @@ Partial Public Class TuitionInviteViewModel
 
                 If ChangePropertyValue(ItemModel.TuitionActivityRate, value, NameOf(TuitionActivityRate)) Then
                     RaisePropertyChanged(NameOf(TuitionActivityRate))
-                    ' Raised alongside so bindings to TuitionActivityRate_TuitionActivityRateLK
+                    ' Raised alongside so bindings to TuitionActivityRate_ActivityRateLK
                     ' re-read after the rate changes.
-                    RaisePropertyChanged(NameOf(TuitionActivityRate_TuitionActivityRateLK))
+                    RaisePropertyChanged(NameOf(TuitionActivityRate_ActivityRateLK))
                 End If
 
                 ItemModel.MarkAsModified()
@@ -1172,7 +1172,7 @@ Partial Public Class TuitionInviteViewModel
                     ' In list view visibility follows TuitionRemission.HasValue, so a change can
                     ' show or hide the field.
                     RaisePropertyChanged(NameOf(TuitionRemission_Visible))
-                    RaisePropertyChanged(NameOf(TuitionRemission_TuitionRemissionLK))
+                    RaisePropertyChanged(NameOf(TuitionRemission_RemissionLK))
                 End If
 
                 ItemModel.MarkAsModified()

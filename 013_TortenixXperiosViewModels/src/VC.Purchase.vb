@@ -20,9 +20,9 @@ Partial Public Class PurchaseViewModelCollection
             'Now insert the entries that don't already exist...
             For Each lkModel As LKPurchaseModel In _reply.ModelList
                 Dim _lkModel As LKPurchaseModel = lkModel
-                ' When appending, entries whose Id already matches a ModelId in VmList are
+                ' When appending, entries whose ID already matches a PurchaseID in VmList are
                 ' skipped; with ClearList set no check is made.
-                If Not ClearList AndAlso VmList.Any(Function(ss) ss.ModelId = _lkModel.Id) Then Continue For
+                If Not ClearList AndAlso VmList.Any(Function(ss) ss.PurchaseID = _lkModel.ID) Then Continue For
                 Await New PurchaseViewModel(Me, True, Nothing, New LKPurchaseViewModel With {.LKPurchaseModel = _lkModel}, False).InitialiseDataloadAsync
             Next
         End Using

@@ -2659,9 +2659,10 @@ Partial Public Class VenueRoomViewModel
 	End Function
 
 	Public Async Function EnsureVenueID_ContactLKLoadedAsync() As Task
-		' Needs LKVenueRoomViewModel and its LKVenueRoomModel to be set. The lookup is loaded
-		' for whatever VenueID holds at the time of the call.
-		Dim ReturnContext = Await Me.LoadLKVenueRoomModelAsync(Me.VenueID, Me.LKVenueRoomViewModel.VenueID_ContactLKProperty, Me.LKVenueRoomViewModel.LKVenueRoomModel.VenueID_ContactLK)
+		' The lookup is loaded for whatever VenueID holds at the time of the call; on an
+		' unsuccessful reply the previous entry is kept.
+		Dim ReturnContext = Await New ContactProxy(UseMaster, False).ContactLookupItemAsync(Me.VenueID)
+		If ReturnContext.Success = True Then Me.VenueID_ContactLK = New LKContactViewModel With {.LKContactModel = ReturnContext.Model}
 	End Function
 
 End Class

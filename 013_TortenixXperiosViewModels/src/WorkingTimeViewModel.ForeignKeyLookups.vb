@@ -20,4 +20,12 @@ Partial Public Class WorkingTimeViewModel
         End Set
     End Property
 
+    ' Read by key when first needed; a failed read leaves the previous entry.
+    Public Async Function EnsureContactID_ContactLKLoadedAsync() As Task
+        If ContactID_ContactLK Is Nothing OrElse ContactID_ContactLK.ID <> ContactID Then
+            Dim Reply = Await New ContactProxy(UseMaster).ContactLookupItemAsync(ContactID)
+            If Reply.Success Then ContactID_ContactLK = New LKContactViewModel With {.LKContactModel = Reply.Model}
+        End If
+    End Function
+
 End Class

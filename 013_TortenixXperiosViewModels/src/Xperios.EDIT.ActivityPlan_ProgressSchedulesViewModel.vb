@@ -57,9 +57,8 @@ Partial Public Class ActivityPlan_ProgressSchedulesViewModel
             End If
             ' The modified marks below are set even when ChangePropertyValue reports no change.
             ItemModel.MarkAsModified()
-            ' Only attached items flag their parent collection. The cast requires the collection
-            ' to derive from ViewModelCollection.
-            If Attached Then DirectCast(Me.ParentCollection, ViewModelCollection).Modified = True
+            ' Only attached items flag their parent collection.
+            If Attached Then Me.ParentCollection.Modified = True
             Me.Modified = True
             PropertyModified(Of Integer)("RecordsCreated", ExistingPropertyValue, True)
         End Set

@@ -57,9 +57,8 @@ Partial Public Class ActivityPlan_SelectByVenueActivityServiceTypeDateViewModel
             End If
             ' The modified marks below are set even when ChangePropertyValue reports no change.
             ItemModel.MarkAsModified()
-            ' Only attached items flag their parent collection. The cast requires the collection
-            ' to derive from ViewModelCollection.
-            If Attached Then DirectCast(Me.ParentCollection, ViewModelCollection).Modified = True
+            ' Only attached items flag their parent collection.
+            If Attached Then Me.ParentCollection.Modified = True
             Me.Modified = True
             PropertyModified(Of System.Guid)("ActivityPlan", ExistingPropertyValue, True)
         End Set
@@ -134,7 +133,7 @@ Partial Public Class ActivityPlan_SelectByVenueActivityServiceTypeDateViewModel
             End If
             ' The modified marks below are set even when ChangePropertyValue reports no change.
             ItemModel.MarkAsModified()
-            If Attached Then DirectCast(Me.ParentCollection, ViewModelCollection).Modified = True
+            If Attached Then Me.ParentCollection.Modified = True
             Me.Modified = True
             PropertyModified(Of String)("ActivityPlanDsc", ExistingPropertyValue, True)
         End Set

@@ -44,4 +44,12 @@ Public Class ConsoleView
     End If
 
   End Sub
+  '=====================================================================================
+  ''' <summary>
+  ''' The panels that show only on a wide screen (800 and over) read the view model's
+  ''' ActualWidth, so each resize hands the window's width to it.
+  ''' </summary>
+  Private Sub ConsoleView_SizeChanged(sender As Object, e As SizeChangedEventArgs) Handles Me.SizeChanged
+    If ConsoleViewModel IsNot Nothing Then ConsoleViewModel.ActualWidth = e.NewSize.Width
+  End Sub
 End Class

@@ -40,6 +40,10 @@ Namespace Infragistics.Win.UltraWinForm
 
     Public Class UltraFormDockArea
         Inherits Control
+        ' The designers give the dock areas a transparent back colour, as the library's own allow.
+        Public Sub New()
+            SetStyle(ControlStyles.SupportsTransparentBackColor, True)
+        End Sub
         Public Property FormManager As UltraFormManager
         Public Property DockedPosition As DockedPosition
     End Class

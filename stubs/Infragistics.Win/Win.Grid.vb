@@ -992,7 +992,8 @@ Namespace Infragistics.Win.UltraWinGrid
             End If
             Dim list = ListBindingHelper.GetList(m_DataSource, m_DataMember)
             Dim band = m_Layout.BandFor(0)
-            For Each pd As PropertyDescriptor In ListBindingHelper.GetListItemProperties(m_DataSource, m_DataMember, Nothing)
+            ' The bound list's item properties (Mono lacks the overload with a data member).
+            For Each pd As PropertyDescriptor In ListBindingHelper.GetListItemProperties(list)
                 If Not GetType(IList).IsAssignableFrom(pd.PropertyType) OrElse pd.PropertyType Is GetType(String) OrElse pd.PropertyType Is GetType(Byte()) Then
                     Dim col = band.Columns.Add(pd.Name)
                     If col.DataType Is Nothing Then col.DataType = pd.PropertyType

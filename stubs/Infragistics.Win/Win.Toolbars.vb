@@ -1124,6 +1124,10 @@ Namespace Infragistics.Win.UltraWinToolbars
     ''' <summary>The area of a form where the manager's toolbars dock.</summary>
     Public Class UltraToolbarsDockArea
         Inherits Control
+        ' The designers give the dock areas a transparent back colour, as the library's own allow.
+        Public Sub New()
+            SetStyle(ControlStyles.SupportsTransparentBackColor, True)
+        End Sub
         Public Property ToolbarsManager As UltraToolbarsManager
         Public Property DockedPosition As DockedPosition
         Public Property InitialResizeAreaExtent As Integer

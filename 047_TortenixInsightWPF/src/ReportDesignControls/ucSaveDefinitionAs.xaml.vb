@@ -386,8 +386,8 @@ Public Class ucSaveDefinitionAs
                 FullName = ""
                 Select Case vmInsightDocument.TortenixDocumentType
                     Case IInsightDocumentViewModel.TortenixDocumentTypeEnum.Report
-                        ' The extension follows the design kind: a template gets .tplx, an
-                        ' InsightView layout .rptx, anything else .ltrx. Mid from Len-4 takes the
+                        ' The extension follows the design kind: a template gets .tplx, a
+                        ' Listing layout .rptx, anything else .ltrx. Mid from Len-4 takes the
                         ' last five characters. For example "Sales.rptx" (10 chars) gives ".rptx"
                         ' and is kept as is, while "Sales" becomes "Sales.rptx".
                         If CType(vmInsightDocument.Design, InsightReportBase).isTemplate Then
@@ -399,7 +399,7 @@ Public Class ucSaveDefinitionAs
                                 FullName = FullName & DefinitionName & ".tplx"
                             End If
                         Else
-                            If vmInsightDocument.Design.ReportLayoutType = ReportLayoutTypeEnum.tortenixInsightView Then
+                            If vmInsightDocument.Design.ReportLayoutType = Tortenix.ViewModels.ReportLayoutTypeEnum.Listing Then
                                 If Len(txtDefinitionName.Text) > 4 AndAlso
                                 Mid(DefinitionName.ToLower,
                                 Len(txtDefinitionName.Text) - 4) = ".rptx" Then

@@ -101,6 +101,14 @@ Partial Public Class ExamSessionViewModel
     End Function
 
     ''' <summary>
+    ''' A new grade row of this session, not yet in the grade list, made current when the session
+    ''' has no grades left.
+    ''' </summary>
+    Private Function GetDefaultExamSessionGradeViewModel() As ExamSessionGradeViewModel
+        Return New ExamSessionGradeViewModel(Me.ExamSessionGradeViewModelCollection, False, New ExamSessionGradeModel With {.ExamSession = Me.ExamSession})
+    End Function
+
+    ''' <summary>
     ''' Checks run in order and the first failure is returned. Base checks run only when all of
     ''' these pass.
     ''' </summary>

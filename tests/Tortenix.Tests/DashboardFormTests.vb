@@ -1,0 +1,150 @@
+Imports Xunit
+Imports System.IO
+Imports System.ServiceModel
+Imports System.ServiceModel.Channels
+Imports System.Threading
+Imports System.Windows.Forms
+Imports Tortenix.Connector
+Imports Tortenix.CoreV4
+Imports Tortenix.DataObject
+Imports Tortenix.DataObject.Models
+
+''' <summary>
+''' V4 dashboard (006) record forms under Windows Forms: the job role record card, opened as
+''' PluginDefinition.DisplayForms opens it for "JobRole", reads its record through the program's
+''' WCF clients from data services on this machine (the address the "local" start parameter
+''' selects) and shows it.
+''' </summary>
+Public Class DashboardFormTests
+
+    ''' <summary>
+    ''' Stands in for the V4 data services the card calls (JobRole, UserField, UserData,
+    ''' CacheManager): job roles held in memory, no user tabs, no user data.
+    ''' </summary>
+    <ServiceBehavior(InstanceContextMode:=InstanceContextMode.Single, UseSynchronizationContext:=False)>
+    Public Class DataServices
+        Implements Tortenix.IDataAccess.IJobRole, Tortenix.IDataAccess.IUserField, Tortenix.IDataAccess.IUserData, Tortenix.IDataAccess.ICacheManager
+
+        Public ReadOnly JobRoles As New Dictionary(Of Guid, tblJobRole)
+        Private ReadOnly CachedTables As New Dictionary(Of String, Date)
+
+        Public Function GetJobRole(ConnectionKey As ConnectionContext, JobRole As Guid) As tblJobRole Implements Tortenix.IDataAccess.IJobRole.GetJobRole
+            Dim Found As tblJobRole = Nothing
+            JobRoles.TryGetValue(JobRole, Found)
+            Return Found
+        End Function
+
+        Public Sub UpdateJobRole(ConnectionKey As ConnectionContext, UpdateContext As UpdateContext, tblJobRole As tblJobRole) Implements Tortenix.IDataAccess.IJobRole.UpdateJobRole
+            JobRoles(tblJobRole.JobRole) = tblJobRole
+        End Sub
+
+        Public Function JobRoleLK(ConnectionKey As ConnectionContext) As Tortenix.Manager.DataObject.DataObjectLookupBase(Of dtoJobRoleLookup) Implements Tortenix.IDataAccess.IJobRole.JobRoleLK
+            Throw New NotSupportedException
+        End Function
+
+        Public Function GetUserTabList(ConnectionKey As ConnectionContext, FunctionKey As String) As List(Of tblUserTab) Implements Tortenix.IDataAccess.IUserField.GetUserTabList
+            Return New List(Of tblUserTab)
+        End Function
+
+        Public Sub UpdateUserTabs(ConnectionKey As ConnectionContext, UpdateContext As UpdateContext, tblUserTab As List(Of tblUserTab)) Implements Tortenix.IDataAccess.IUserField.UpdateUserTabs
+            Throw New NotSupportedException
+        End Sub
+
+        Public Function GetUserFieldScript(ConnectionKey As ConnectionContext, RecordCardIDColumnTableAlias As String, FunctionKey As String, IDColumnName As String, CRMContactAlias As String) As String Implements Tortenix.IDataAccess.IUserField.GetUserFieldScript
+            Throw New NotSupportedException
+        End Function
+
+        Public Function GetUserData(ConnectionKey As ConnectionContext, FunctionKey As String, KeyValue As Guid) As wrapUserData Implements Tortenix.IDataAccess.IUserData.GetUserData
+            Return New wrapUserData
+        End Function
+
+        Public Sub UpdateUserData(ConnectionKey As ConnectionContext, UpdateContext As UpdateContext, wrapUserData As wrapUserData) Implements Tortenix.IDataAccess.IUserData.UpdateUserData
+            Throw New NotSupportedException
+        End Sub
+
+        Public Function GetCacheList(ConnectionKey As ConnectionContext) As Dictionary(Of String, Date) Implements Tortenix.IDataAccess.ICacheManager.GetCacheList
+            Return CachedTables
+        End Function
+
+        Public Sub UpdateSortableLookupList(ConnectionKey As ConnectionContext, UpdateContext As UpdateContext, RecordType As String, SortableLookupList As List(Of dtoSortableRecordCardUpdate)) Implements Tortenix.IDataAccess.ICacheManager.UpdateSortableLookupList
+            Throw New NotSupportedException
+        End Sub
+
+        Public Sub EnsureTableIsInLookupTable(ConnectionKey As ConnectionContext, TableName As String) Implements Tortenix.IDataAccess.ICacheManager.EnsureTableIsInLookupTable
+            If Not CachedTables.ContainsKey(TableName.ToLower) Then CachedTables.Add(TableName.ToLower, Date.Now)
+        End Sub
+    End Class
+
+    <Fact>
+    Public Sub JobRoleCard_ShowsTheRecordReadFromTheDataServices()
+        Const CustomerNo As Integer = 90417
+        Dim CacheFolder As String = Path.Combine(TortenixUserSettings.GetUserSettingsDirectory, "LocalCache", "Cloud_" & CustomerNo)
+        Dim WasLocal As Boolean = ConnectorSharedData.UseLocalWebServer
+        Dim WasConnection As Connection = ConnectorSharedData.curConnection
+        Dim WasProduct As IProduct = Common.Product
+        Dim WasUser As tblUser = Common.CurrenttblUser
+        Dim WasContext As SynchronizationContext = SynchronizationContext.Current
+        Dim WasAutoInstall As Boolean = WindowsFormsSynchronizationContext.AutoInstall
+        If Directory.Exists(CacheFolder) Then Directory.Delete(CacheFolder, True)
+
+        ' As DashboardMgr does for the "local" start parameter, and the console once the database
+        ' is open: a cloud connection, a user, and the function in the loaded list.
+        ConnectorSharedData.UseLocalWebServer = True
+        ConnectorSharedData.curConnection = New Connection With {.ConnectionType = Connection.ConnectionTypeEnum.Cloud, .TortenixCustomerNo = CustomerNo}
+        Common.Product = Nothing
+        Common.CurrenttblUser = New tblUser With {.UserID = Guid.Empty}
+        If Not Common.LoadedFunctionList.ContainsKey("JobRole") Then
+            Common.LoadedFunctionList.Add("JobRole", New FunctionInfo("Job Roles", 7, "RW", "JobRole", FunctionInfo.FunctionTypes.Form, True, False))
+        End If
+        ' Mono's WCF client waits on the calling thread's synchronization context; on a thread
+        ' holding Windows Forms' own it hangs now and then, so the card runs without one.
+        WindowsFormsSynchronizationContext.AutoInstall = False
+        SynchronizationContext.SetSynchronizationContext(Nothing)
+
+        Dim Services As New DataServices
+        Dim Record As New tblJobRole With {.JobRoleDsc = "Peripatetic Teacher"}
+        Services.JobRoles.Add(Record.JobRole, Record)
+
+        Dim Binding As New CustomBinding
+        DashboardCloudService.InitialiseBinding(Binding)
+        Dim Hosts As New List(Of ServiceHost)
+        Try
+            For Each Endpoint In {(GetType(Tortenix.IDataAccess.IJobRole), "JobRole", "Education"),
+                                  (GetType(Tortenix.IDataAccess.IUserField), "UserField", "Dashboard"),
+                                  (GetType(Tortenix.IDataAccess.IUserData), "UserData", "Dashboard"),
+                                  (GetType(Tortenix.IDataAccess.ICacheManager), "CacheManager", "Dashboard")}
+                Dim Host As New ServiceHost(Services)
+                Host.AddServiceEndpoint(Endpoint.Item1, Binding, DashboardCloudService.getEndpointAddress(Endpoint.Item2, Endpoint.Item3))
+                Host.Open()
+                Hosts.Add(Host)
+            Next
+
+            Dim Card As New Tortenix.Dashboard.frmJobRole
+            Try
+                Dim LookupViewDatasource As Object = Nothing
+                Card.Display(formDisplayType.Display, Record.JobRole, LookupViewDatasource)
+
+                Assert.True(Card.Visible)
+                Assert.True(Card.Exists)
+                Assert.Equal("Peripatetic Teacher", Card.Controls.Find("txtJobRole", True).Single.Text)
+                ' Showing the record raised TextChanged; the card does not count that as an edit.
+                Assert.False(Card.Modified)
+            Finally
+                Card.Close()
+                Card.Dispose()
+            End Try
+        Finally
+            For Each Host In Hosts
+                Host.Close()
+            Next
+            SynchronizationContext.SetSynchronizationContext(WasContext)
+            WindowsFormsSynchronizationContext.AutoInstall = WasAutoInstall
+            Common.CurrenttblUser = WasUser
+            Common.Product = WasProduct
+            ConnectorSharedData.curConnection = WasConnection
+            ConnectorSharedData.UseLocalWebServer = WasLocal
+            If Directory.Exists(CacheFolder) Then Directory.Delete(CacheFolder, True)
+        End Try
+    End Sub
+
+End Class
