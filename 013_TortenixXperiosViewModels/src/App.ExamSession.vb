@@ -96,13 +96,7 @@ Partial Public Class ExamSessionViewModel
         Dim srcResult As New ServerReplyContext
         Dim lcResult As ServerReplyContext
 
-        ' The product list is requested only when srcResult reports success. Otherwise that reply
-        ' is returned as it is.
-        If srcResult.Success Then
-            lcResult = Await RequestProductList()
-        Else
             lcResult = srcResult
-        End If
 
         Return lcResult
     End Function

@@ -99,9 +99,7 @@ Partial Public Class AuditionViewModel
             End If
 
         End If
-        ' Related records are saved only when the last list save succeeded. Otherwise its failing
-        ' reply is returned unchanged.
-        Return If(ReplyContext.Success, Await SaveRelatedRecordsAsync(), ReplyContext)
+        Return ReplyContext
 
     End Function
     Public Overrides Async Function DropExecuteAsync(DropDetail As DropDetail) As Task

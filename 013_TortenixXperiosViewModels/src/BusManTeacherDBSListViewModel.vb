@@ -238,14 +238,8 @@ Public Class BusManTeacherDBSListViewModel : Inherits DialogViewModel
     End Function
 
     Public Async Function LoadDBSListAsync() As Task
-        Dim ReplyContext = Await New Teacher_SelectTeacherDBSInfoProxy().SelectByAsync(Nothing, Nothing)
+        Await Teacher_SelectTeacherDBSInfoViewModelCollection.GetItemsAsync(Nothing, Nothing)
 
-        ' If the load fails, the current rows are left as they are.
-        If ReplyContext.Success Then
-            ' The list is cleared before loading so rows from an earlier load don't remain.
-            Teacher_SelectTeacherDBSInfoViewModelCollection.FilteredViewModelList.Clear()
-            Teacher_SelectTeacherDBSInfoViewModelCollection.FilteredViewModelList.Load(ReplyContext.ModelList)
-        End If
 
     End Function
 

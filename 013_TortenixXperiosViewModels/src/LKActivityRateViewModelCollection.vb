@@ -38,9 +38,7 @@ Public Class LKActivityRateViewModelCollection
                     If IncludeArchive Then
                         Return VMLK.Where(Function(x) x.ActivityRateDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(LookupTakeNo)
                     Else
-                        ' Without archived rates, the filter text may match either the description
-                        ' or the account code, ignoring case.
-                        Return VMLK.Where(Function(x) (x.ActivityRateDsc.ToLower.StartsWith(LKFilter.ToLower) OrElse x.AccountCode.ToLower.StartsWith(LKFilter.ToLower)) AndAlso x.Archive = False).Take(LookupTakeNo)
+                        Return VMLK.Where(Function(x) x.ActivityRateDsc.ToLower.StartsWith(LKFilter.ToLower) AndAlso x.Archive = False).Take(LookupTakeNo)
                     End If
 
                 End If

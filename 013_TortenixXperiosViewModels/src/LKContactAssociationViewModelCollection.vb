@@ -165,6 +165,21 @@ Public Class LKContactAssociationViewModelCollection
         Return xc
     End Function
 
+    ''' <summary>
+    ''' Loads the associations of one contact (ContactID) into VMLK, in the same way as LoadLookupItemsAsync.
+    ''' </summary>
+    Public Async Function GetContactsAssociationsToContactAsync(ContactID As Guid) As Task(Of Tortenix.Xperios.Core.ServerReplyContext)
+        Dim xc = Await New Tortenix.Xperios.DataProxy.ContactAssociationProxy().ContactAssociationLookupByContactIDAsync(ContactID)
+        VMLK = New System.Collections.ObjectModel.ObservableCollection(Of Tortenix.Xperios.ViewModels.LKContactAssociationViewModel)
+        If xc.Success Then
+            For Each lkItem In xc.ModelList
+                VMLK.Add(New Tortenix.Xperios.ViewModels.LKContactAssociationViewModel With {.LKContactAssociationModel = lkItem, .ParentCollection = Me})
+            Next
+        End If
+        RaisePropertyChanged("VMFilteredLK")
+        Return xc
+    End Function
+
     Public Overrides Async Function SetSelectedAsync(Index As Integer) As Task
         If Index = -1 Then
             ' -1 selects the first shown, unarchived item.

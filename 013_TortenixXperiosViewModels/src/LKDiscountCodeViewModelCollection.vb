@@ -122,10 +122,7 @@ Public Class LKDiscountCodeViewModelCollection
     Public Overrides Async Function SetSelectedAsync(Index As Integer) As Task
         Try
             If Index = -1 Then
-                Await SetCurrentLKViewModelAsync(VMFilteredLK _
-                    .Where(Function(x)
-                        Return (x.ID = OptionalSelectedID OrElse x.LKDiscountCodeModel.DiscountCode = OptionalSelectedName)
-                    End Function).FirstOrDefault)
+                Await SetCurrentLKViewModelAsync(VMFilteredLK.Where(Function(x) x.Archive = False).FirstOrDefault)
             Else
                 ' ElementAtOrDefault gives Nothing for an out-of-range index, which clears the
                 ' selection.

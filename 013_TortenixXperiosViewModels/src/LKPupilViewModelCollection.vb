@@ -75,7 +75,7 @@ Public Class LKPupilViewModelCollection
 
 
     Public Overrides Sub RefreshModifiedItem(ID As System.Guid)
-        Dim ModifiedItem As LKPupilViewModel = (From App In VMLK Where App.GetKey = ID).FirstOrDefault
+        Dim ModifiedItem As LKPupilViewModel = (From App In VMLK Where App.ID = ID).FirstOrDefault
         ModifiedItem.LookupChanged("")
     End Sub
 

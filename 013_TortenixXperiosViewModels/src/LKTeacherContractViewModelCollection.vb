@@ -27,13 +27,13 @@ Public Class LKTeacherContractViewModelCollection
                     If XperiosViewModel.IncludeArchive Then
                         Return FList.Take(XperiosViewModel.LookupTakeNo)
                     Else
-                        Return FList.Where(Function(x) x.TeacherContractLKVisible).Take(XperiosViewModel.LookupTakeNo)
+                        Return FList.Where(Function(x) Not x.Archive).Take(XperiosViewModel.LookupTakeNo)
                     End If
                 Else
                     If XperiosViewModel.IncludeArchive Then
                         Return VMLK.Where(Function(x) x.TeacherContractDsc.ToLower.StartsWith(LKFilter.ToLower)).Take(XperiosViewModel.LookupTakeNo)
                     Else
-                        Return VMLK.Where(Function(x) x.TeacherContractDsc.ToLower.StartsWith(LKFilter.ToLower) And x.TeacherContractLKVisible).Take(XperiosViewModel.LookupTakeNo)
+                        Return VMLK.Where(Function(x) x.TeacherContractDsc.ToLower.StartsWith(LKFilter.ToLower) And Not x.Archive).Take(XperiosViewModel.LookupTakeNo)
                     End If
                 End If
             Catch ex As Exception

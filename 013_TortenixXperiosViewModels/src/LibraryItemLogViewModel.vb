@@ -39,8 +39,6 @@ Partial Public Class LibraryItemLogViewModel
             ' during initialisation.
             Me.ParentCollection.VmList.Add(Me)
         End If
-        ' Every log view model starts with its relationship set to NotSpecified.
-        Relationship = TortenixCoreEnums.XeroRelationship.NotSpecified
         ' The literal text "LibraryItemLogs"; code that compares item type descriptions must
         ' use exactly this text.
         Me.ItemTypeDsc = "LibraryItemLogs"
@@ -3851,12 +3849,5 @@ Partial Public Class LibraryItemLogViewModel
         Return True
     End Function
 
-    ''' <summary>
-    ''' Awaits EnsureContactID_ContactLKLoadedAsync. All the ContactID_ read-only fields take
-    ''' their values from ContactID_ContactLK.
-    ''' </summary>
-    Private Async Function LoadContactLookupAsync() As Task
-        Await EnsureContactID_ContactLKLoadedAsync()
-    End Function
 
 End Class

@@ -105,6 +105,18 @@ Public Class WPFBootstrapper
 		End Try
 	End Sub
 
+	''' <summary>
+	''' V5's start (025 Startup.vb, a Sub Main with no Application object): makes the
+	''' Application, gives it MainView as its main window, starts up with all errors caught, and
+	''' runs the message loop until the application shuts down.
+	''' </summary>
+	Public Sub Run(MainView As Window)
+		Dim app As Application = If(Application.Current, New Application)
+		app.MainWindow = MainView
+		StartUp(True)
+		app.Run()
+	End Sub
+
 	Public ReadOnly Property MainWindow As Window
 		Get
 			Return Application.Current.MainWindow
