@@ -138,6 +138,13 @@ Partial Public Class ConsultationEventServiceTypeViewModel
 
 #Region "LK ServiceType "
 
+  Public ReadOnly Property ServiceType_DisplayName As String
+    Get
+      If Bootstrapper.IsDesignMode Then Return "(DisplayName)"
+      Return ServiceType_ServiceTypeLK?.DisplayName
+    End Get
+  End Property
+
   ''' <summary>
   ''' The ServiceType_ details follow the same pattern as the school ones, reading from
   ''' ServiceType_ServiceTypeLK. Their hook keys use the ServiceType_ prefix.

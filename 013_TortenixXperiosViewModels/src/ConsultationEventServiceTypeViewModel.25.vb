@@ -4,20 +4,9 @@ Partial Public Class ConsultationEventServiceTypeViewModel
 
 #Region "LKs"
 
-    Public Async Function EnsureActivityPlan_ActivityPlanLKLoadedAsync() As Task
-        ' Returns only after CurrentModel has produced the activity plan lookup context.
-        Dim actCtx = Await CurrentModel.GetLKContextAsync(Of LKActivityPlanModel)
-    End Function
 
     Private Async Function LoadSchoolLKsAsync() As Task
         Await EnsureSchoolID_SchoolLKLoadedAsync()
-    End Function
-
-    ''' <summary>
-    ''' Wraps the public Ensure method so plans finish loading before the event is edited.
-    ''' </summary>
-    Private Async Function LoadActivityPlanLKsAsync() As Task
-        Await EnsureActivityPlan_ActivityPlanLKLoadedAsync()
     End Function
 
 #End Region

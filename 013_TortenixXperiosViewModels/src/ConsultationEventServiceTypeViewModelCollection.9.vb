@@ -28,7 +28,7 @@ Partial Public Class ConsultationEventServiceTypeViewModelCollection
         Next
 
         ' The before-update hook runs only for modified items that are not yet on the server.
-        For Each ConsultationEventServiceTypeViewModel In VmList.Where(Function(x) x.Modified = True AndAlso x.ExistsOnServer = False)
+        For Each ConsultationEventServiceTypeViewModel In VmList.Where(Function(x) x.Modified = True AndAlso x.ItemModelBase.IsAdded)
             msg = Await ConsultationEventServiceTypeViewModel.BeforeUpdateUserCodeAsync
             If msg.Success = False Then
                 Return msg
@@ -36,7 +36,7 @@ Partial Public Class ConsultationEventServiceTypeViewModelCollection
         Next
 
         ' Only items not yet on the server and not deleted are sent in the main save.
-        Dim lst As List(Of ConsultationEventServiceTypeModel) = VmList.Where(Function(x) x.ExistsOnServer = False _
+        Dim lst As List(Of ConsultationEventServiceTypeModel) = VmList.Where(Function(x) x.ItemModelBase.IsAdded _
                                                                                      AndAlso x.ItemModelBase.IsDeleted = False).Select(Function(ConsultationEventServiceTypeViewModel) ConsultationEventServiceTypeViewModel.ItemModel).ToList
 
         ' When no item needs saving, the sync calls, the after-update hooks and the progress
@@ -118,7 +118,7 @@ Partial Public Class ConsultationEventServiceTypeViewModelCollection
         ' The list is copied with ToList so that items can be removed from VmList inside the
         ' loop. Only items still flagged Modified and marked for cache update are accepted
         ' here.
-        For Each ConsultationEventServiceTypeViewModel In VmList.Where(Function(x) (x.Modified = True AndAlso x.MarkItemForCacheUpdate = True)).ToList
+        For Each ConsultationEventServiceTypeViewModel In VmList.Where(Function(x) (x.Modified = True AndAlso x.LKConsultationEventServiceTypeViewModel IsNot Nothing AndAlso x.LKConsultationEventServiceTypeViewModel.ModifyProperties = True)).ToList
             ConsultationEventServiceTypeViewModel.ItemModel.AcceptAllChanges()
 
             ' The state is read after AcceptAllChanges, so only items whose state is still

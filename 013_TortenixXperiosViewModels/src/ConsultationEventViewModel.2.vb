@@ -28,7 +28,7 @@ Partial Public Class ConsultationEventViewModel
                 objOldValue = ItemModel.FilterType
                 ' Notifications are raised only on a real change. FilterType_Formatted is raised
                 ' too because its text comes from the code.
-                If ChangePropertyValue(ItemModel.FilterType, value) = True Then
+                If ChangePropertyValue(Of Byte)(ItemModel.FilterType, value) = True Then
                     RaisePropertyChanged("FilterType")
                     RaisePropertyChanged("FilterType_Formatted")
                 End If
@@ -785,7 +785,7 @@ Partial Public Class ConsultationEventViewModel
             ' LKViewModel is set. Otherwise the abbreviation is derived from DisplayName.
             If strAbbrv = "" Then
                 If LKViewModel Is Nothing Then
-                    strAbbrv = Core.GetAbbreviation(DisplayName)
+                    strAbbrv = CoreFunctions.GetAbbreviation(DisplayName)
                 Else
                     strAbbrv = LKViewModel.AbbrvDsc
                 End If

@@ -959,6 +959,14 @@ Partial Public Class ConsultationEventViewModel
         End Get
     End Property
 
+    Private Function IsServiceTypeUnallocated(ServiceType As LKServiceTypeViewModel) As Boolean
+        Return Not Me.ConsultationEventServiceTypeViewModelCollection.VmList.Any(Function(x) x.ServiceType = ServiceType.ID)
+    End Function
+
+    Private Function GetServiceTypeSortKey(ServiceType As LKServiceTypeViewModel) As String
+        Return ServiceType.DisplayName
+    End Function
+
     Public Property SelectedLKServiceTypeViewModel As LKServiceTypeViewModel
         Get
             Return m_SelectedLKServiceTypeViewModel

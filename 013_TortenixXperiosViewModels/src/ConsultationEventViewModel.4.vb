@@ -137,7 +137,7 @@ Partial Public Class ConsultationEventViewModel
             ' null.
             If AcademicYear_AcademicYearLK IsNot Nothing Then
                 ' DirectCast throws if the lookup item is not an AcademicYearLKViewModel.
-                Return DirectCast(AcademicYear_AcademicYearLK, AcademicYearLKViewModel).YearStart
+                Return DirectCast(AcademicYear_AcademicYearLK, LKAcademicYearViewModel).YearStart
             End If
 
             Return Nothing
@@ -148,7 +148,7 @@ Partial Public Class ConsultationEventViewModel
     Public ReadOnly Property YearEnd As Date 'Remoted loading of AcademicYear End
         Get
             If AcademicYear_AcademicYearLK IsNot Nothing Then
-                Return DirectCast(AcademicYear_AcademicYearLK, AcademicYearLKViewModel).YearEnd
+                Return DirectCast(AcademicYear_AcademicYearLK, LKAcademicYearViewModel).YearEnd
             End If
 
             Return Nothing
@@ -193,7 +193,7 @@ Partial Public Class ConsultationEventViewModel
     Public Overrides Sub BeforeGetItem()
         ' Sets the mask so the ConsultationEventServiceTypes dependants are requested along with
         ' the item.
-        IncludeDependantsMask = SystemListEnum.ConsultationEventServiceTypes
+        IncludeDependantsMask = ConsultationEventDependantEnum.ConsultationEventServiceTypeModel
     End Sub
 
     Public Overrides Sub ViewModeChanged()

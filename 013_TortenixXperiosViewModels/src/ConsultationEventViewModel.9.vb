@@ -18,11 +18,11 @@ Partial Public Class ConsultationEventViewModel
 
     Await Me.EnsureItemLoadedAsync()
 
-    Select Case DropDetail.Source
+    Select Case DropDetail.SourceName
 
       ' Every drop source falls through to this branch, so no drop is ever accepted.
       Case Else
-        Me.RaiseErrorMessage("Not supported", "Nested Consultation cannot be moved or copied to another Consultation")
+        BaseViewModel.DisplayErrorMessage("Not supported", "Nested Consultation cannot be moved or copied to another Consultation")
 
     End Select
 
