@@ -544,6 +544,13 @@ Public Class ViewLoader
     ''' Processes the communication in a popout dialog where necessary.
     ''' </summary>
     ''' <param name="CommunicationsViewModel">The communication.</param>
+    ''' <summary>
+    ''' The current program's mail goes through its communications view.
+    ''' </summary>
+    Public Sub SendMail(MailViewModel As Object) Implements IViewLoader.SendMail
+        ProcessCommunication(CType(MailViewModel, ICommunicationsViewModel))
+    End Sub
+
     Public Sub ProcessCommunication(CommunicationsViewModel As ICommunicationsViewModel) Implements IViewLoader.ProcessCommunication
 
         If Application.Current IsNot Nothing Then
