@@ -77,12 +77,20 @@ Partial Public Class Application
         Dim webClient As HttpClient = New HttpClient(httpClientHandler) With {
           .Timeout = TimeSpan.FromMinutes(1)
       }
+        ' The Zendevio proxies pick their own server, so they get a client of their own.
+        Dim zendevioClient As New HttpClient(httpClientHandler) With {.Timeout = TimeSpan.FromMinutes(1)}
         ' A client that already has an address keeps it, so the setting points every proxy at that server.
-        If Not String.IsNullOrEmpty(Bootstrapper.PlatformHelper.TortenixConfigViewModel.DataServerAddress) Then webClient.BaseAddress = New Uri(Bootstrapper.PlatformHelper.TortenixConfigViewModel.DataServerAddress)
+        Dim DataServerAddress = Bootstrapper.PlatformHelper.TortenixConfigViewModel.DataServerAddress
+        If Not String.IsNullOrEmpty(DataServerAddress) Then
+            webClient.BaseAddress = New Uri(DataServerAddress)
+            zendevioClient.BaseAddress = New Uri(DataServerAddress)
+        End If
 
         ' Each call signs in again and overwrites the Authorization header on this one shared
-        ' client.
+        ' client. Both Xperios proxy layers (039 and the shared 054) and the Zendevio proxies need it.
         TortenixBaseProxy.SetWebAccessDefaults(Function() ConfigureHttpClientAsync(webClient))
+        Xperios.Shared.DataProxy.TortenixBaseProxy.SetWebAccessDefaults(Function() ConfigureHttpClientAsync(webClient))
+        Zendevio.DataProxy.ZendevioBaseProxy.SetWebAccessDefaults(Function() ConfigureHttpClientAsync(zendevioClient))
         SetInternetConnection()
 
         ' This event is raised on a background thread, not the UI thread.

@@ -39,11 +39,11 @@ Public Class winSplash
 
         ' Production is the default. The "local" switch below may override it, so this must run
         ' before the argument loop.
-        Xperios.DataProxy.ProxyHelper.DataMgrInstance = DataMgrInstanceEnum.Production
-        ViewModels.Bootstrapper.IsDesignMode = False
+        Xperios.Shared.DataProxy.ProxyHelper.DataMgrInstance = DataMgrInstanceEnum.Production
+        Bootstrapper.IsDesignMode = False
 
         ' Dummy Values for now
-        If Debugger.IsAttached Then ViewModels.Bootstrapper.InTestMode = True
+        If Debugger.IsAttached Then Bootstrapper.InTestMode = True
 
         ' Set the App Mode
         XperiosViewModel.IsUpdatingAvailable = Not Debugger.IsAttached
@@ -58,7 +58,7 @@ Public Class winSplash
         For Each Arg In Args
             If Arg.Equals("local", StringComparison.CurrentCultureIgnoreCase) Then
                 ' Force Local Database to be selected by Default   
-                Xperios.DataProxy.ProxyHelper.DataMgrInstance = DataMgrInstanceEnum.Local
+                Xperios.Shared.DataProxy.ProxyHelper.DataMgrInstance = DataMgrInstanceEnum.Local
             ElseIf Arg.Equals("checkforupdates", StringComparison.CurrentCultureIgnoreCase) Then
                 ' Force Updates to always be checked for
                 XperiosViewModel.IsUpdatingAvailable = True
@@ -163,7 +163,7 @@ Public Class winSplash
                                  ' Ignore
                              End Try
                          Else
-                             Dim newProxy = New Xperios.DataProxy.ConnectionManagerProxy
+                             Dim newProxy = New Xperios.Shared.DataProxy.ConnectionManagerProxy
 
                              ' Complete Check For Updates and Login Together
                              Try
@@ -209,7 +209,7 @@ Public Class winSplash
                                      If Bootstrapper.InNoAdminMode Then NewArgs &= "noadmin "
                                      If Bootstrapper.InShowIDsMode Then NewArgs &= "showids "
                                      If Not Bootstrapper.RunBackgroundThreads Then NewArgs &= "notasks "
-                                     If DataProxy.ProxyHelper.DataMgrInstance <> DataMgrInstanceEnum.Production Then NewArgs &= "staging "
+                                     If Xperios.Shared.DataProxy.ProxyHelper.DataMgrInstance <> DataMgrInstanceEnum.Production Then NewArgs &= "staging "
                                      If Bootstrapper.InTestMode Then NewArgs &= "test "
 
                                      Dim Info As New ProcessStartInfo With {.FileName = procApp & "\Tortenix.Xperios.UpdaterX64.exe", .WindowStyle = ProcessWindowStyle.Hidden, .UseShellExecute = True, .Arguments = NewArgs}
@@ -278,7 +278,7 @@ Public Class winSplash
                              End If
 
                          Case > 1
-                             Xperios.ViewModels.XperiosViewModel.ConsoleViewModel.DisplayMode = ConsoleViewDisplayModeEnum.Default
+                             Xperios.ViewModels.XperiosViewModel.ConsoleViewModel.DisplayMode = ConsoleViewDisplayModeEnum.SelectDatabase
                              Dispatcher.Invoke(Sub() DialogResult = True)
 
                              Exit Function
