@@ -3,8 +3,9 @@
 ' model of 038: one table per model, made from the model's own GetCreateSQLite, in a SQLite file
 ' of its own. The APIKey header chooses the database: the master key gives Master.db, a customer's
 ' APIKey0 (looked up in the master database's tblCustomer) gives Customer<CustomerNo>.db; any
-' other key is refused. Replies are 014's envelopes, written with Newtonsoft's default settings
-' as BaseProxy reads them.
+' other key is refused. A model on a contact (customer, user) comes with its contact row, and
+' {Model}DependantsMask brings its dependant lists (a user's rights). Replies are 014's envelopes,
+' written with Newtonsoft's default settings as BaseProxy reads them.
 Imports System.Globalization
 Imports System.IO
 Imports System.Net
@@ -227,13 +228,22 @@ Public Class DataServer
                 Select Case Name.ToLowerInvariant
                     Case "includearchive"
                         If Not Boolean.Parse(Query(Name)) AndAlso Table.Columns.ContainsKey("Archive") Then Sql.Append(" and Archive = 0")
-                    Case "offset", "take"
+                    Case "offset", "take", "includecontact"
                     Case Else
-                        If Not Table.Columns.ContainsKey(Name) Then Throw New ArgumentException($"{Table.TableName} has no column {Name}")
-                        Dim Column = Table.Columns(Name)
+                        If Name.EndsWith("DependantsMask", StringComparison.OrdinalIgnoreCase) Then Continue For
                         Dim ParamName = "@p" & Cmd.Parameters.Count
-                        Sql.Append($" and [{Column}] = {ParamName}")
-                        Cmd.Parameters.AddWithValue(ParamName, ToDb(FromText(Query(Name).Trim(), ColumnType(Table, Column))))
+                        If Table.Columns.ContainsKey(Name) Then
+                            Dim Column = Table.Columns(Name)
+                            Sql.Append($" and [{Column}] = {ParamName}")
+                            Cmd.Parameters.AddWithValue(ParamName, ToDb(FromText(Query(Name).Trim(), ColumnType(Table, Column))))
+                        Else
+                            ' A model on a contact (as a user or customer) is filtered on its contact's columns too.
+                            Dim Contact = GetContactTable(Db, Table)
+                            If Contact Is Nothing OrElse Not Contact.Columns.ContainsKey(Name) Then Throw New ArgumentException($"{Table.TableName} has no column {Name}")
+                            Dim Column = Contact.Columns(Name)
+                            Sql.Append($" and [{Table.Keys(0)}] in (Select ContactID from [{Contact.TableName}] where RecordDeleted = 0 and [{Column}] = {ParamName})")
+                            Cmd.Parameters.AddWithValue(ParamName, ToDb(FromText(Query(Name).Trim(), ColumnType(Contact, Column))))
+                        End If
                 End Select
             Next
             If Condition.Contains("@Since") Then Cmd.Parameters.AddWithValue("@Since", ToDb(ParseDate(Query("LastSyncDateTime"))))
@@ -256,9 +266,60 @@ Public Class DataServer
                     Models.Add(Model)
                 End While
             End Using
+            ReadContactsAndDependants(Db, Table, Query, Models)
             Return Models
         End Using
     End Function
+
+    ''' <summary>
+    ''' The contact table when the model stands on a contact (a ContactBaseModel, whose key is its
+    ''' contact's ContactID, as vw_Customer and the user lookup join them); else Nothing.
+    ''' </summary>
+    Private Function GetContactTable(Db As SqliteConnection, Table As ModelTable) As ModelTable
+        If Not GetType(ContactBaseModel).IsAssignableFrom(Table.ModelType) Then Return Nothing
+        Dim Contact = GetModelTable("Contact")
+        EnsureTable(Db, Contact)
+        Return Contact
+    End Function
+
+    ''' <summary>
+    ''' Each model with its contact (unless IncludeContact=False) and with the dependants that its
+    ''' {Model}DependantsMask names: a bit of {Model}DependantEnum names a dependant model (as
+    ''' UserRightModel), whose rows holding the parent's key fill the parent's list (UserRightModels).
+    ''' </summary>
+    Private Sub ReadContactsAndDependants(Db As SqliteConnection, Table As ModelTable, Query As Specialized.NameValueCollection, Models As List(Of IBaseModel))
+        If Models.Count = 0 Then Return
+        Dim KeyOf = Function(Model As IBaseModel) Table.Properties(Table.Keys(0)).GetValue(Model).ToString()
+        Dim Contact = GetContactTable(Db, Table)
+        If Contact IsNot Nothing AndAlso Not String.Equals(Query("IncludeContact"), "False", StringComparison.OrdinalIgnoreCase) Then
+            For Each Model In Models
+                Dim Found = ReadModels(Db, Contact, New Specialized.NameValueCollection From {{"ContactID", KeyOf(Model)}}, "").FirstOrDefault()
+                If Found IsNot Nothing Then CType(Model, ContactBaseModel).ContactModel = CType(Found, ContactModel)
+            Next
+        End If
+        For Each Name In Query.AllKeys
+            If Name Is Nothing OrElse Not Name.EndsWith("DependantsMask", StringComparison.OrdinalIgnoreCase) Then Continue For
+            Dim Mask = Long.Parse(Query(Name).Trim())
+            Dim DependantEnum = ModelAssembly.GetType("Tortenix.Xperios.Models." & Name.Substring(0, Name.Length - "sMask".Length) & "Enum", False, True)
+            If DependantEnum Is Nothing Then Continue For
+            For Each Field In DependantEnum.GetFields(BindingFlags.Public Or BindingFlags.Static)
+                Dim Bit = Convert.ToInt64(Field.GetValue(Nothing))
+                If Bit = 0 OrElse (Mask And Bit) <> Bit OrElse Not Field.Name.EndsWith("Model") Then Continue For
+                Dim Dependant = GetModelTable(Field.Name.Substring(0, Field.Name.Length - "Model".Length))
+                Dim ListProp As PropertyInfo = Nothing
+                If Dependant Is Nothing OrElse Not Table.Properties.TryGetValue(Field.Name & "s", ListProp) Then Continue For
+                EnsureTable(Db, Dependant)
+                If Not Dependant.Columns.ContainsKey(Table.Keys(0)) Then Continue For
+                For Each Model In Models
+                    Dim List = CType(Activator.CreateInstance(ListProp.PropertyType), IList)
+                    For Each Row In ReadModels(Db, Dependant, New Specialized.NameValueCollection From {{Table.Keys(0), KeyOf(Model)}}, "")
+                        List.Add(Row)
+                    Next
+                    ListProp.SetValue(Model, List)
+                Next
+            Next
+        Next
+    End Sub
 
     ''' <summary>
     ''' Rows changed since LastSyncDateTime, a page of them by Offset and Take, with the count of
