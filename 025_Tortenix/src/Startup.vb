@@ -19,7 +19,9 @@ Module Startup
     <STAThread()> _
     Sub Main()
         DataProxy.TortenixBaseProxy.SetWebAccessDefaults(False)
-        Zendevio.DataProxy.ZendevioBaseProxy.SetWebAccessDefaults(False)
+        ' The Zendevio proxies take their web client from a factory; they get one client of their own.
+        Dim ZendevioHttpClient As New Net.Http.HttpClient()
+        Zendevio.DataProxy.ZendevioBaseProxy.SetWebAccessDefaults(Function() Task.FromResult(ZendevioHttpClient), False)
 
         'CATCH NETWORK STATE CHANGE AND UPDATE
         SetInternetConnection()
@@ -31,7 +33,11 @@ Module Startup
         Dim appBootstrapper As New WPFBootstrapper
 
         'WIRE UP INTERFACES TO CONCRETE, UI SPECIFIC IMPLEMENTATIONS
-        Bootstrapper.Bind(Of ICommandFactory, GenericCommand)()
+        Bootstrapper.Bind(Of Core.WPF.ICommandFactory, GenericCommand)()
+        ' V5's view models ask for the command factory under 024's and 014's names of the same interface.
+        Bootstrapper.Bind(Of Core.ICommandFactory, GenericCommand)()
+        Bootstrapper.Bind(Of Xperios.Core.ICommandFactory, GenericCommand)()
+        Bootstrapper.Bind(Of Xperios.Core.IZendevioAuthentication, Xperios.MSAL.ZendevioAuthentication)()
         Bootstrapper.Bind(Of IViewLoader, ViewLoader)()
         Bootstrapper.Bind(Of IHelpManager, HelpManager)()
         Bootstrapper.Bind(Of IStyleManager, StyleManager)()

@@ -16,13 +16,13 @@ Public Interface ICommandFactory
 End Interface
 
 Public Class GenericCommand
-    Implements ICommandFactory
+    Implements ICommandFactory, Global.Tortenix.Core.ICommandFactory, Global.Tortenix.Xperios.Core.ICommandFactory
 
-    Public Function CreateCommandInstance(action As Action(Of Object), predicate As Func(Of Object, Boolean)) As Object Implements ICommandFactory.CreateCommandInstance
+    Public Function CreateCommandInstance(action As Action(Of Object), predicate As Func(Of Object, Boolean)) As Object Implements ICommandFactory.CreateCommandInstance, Global.Tortenix.Core.ICommandFactory.CreateCommandInstance, Global.Tortenix.Xperios.Core.ICommandFactory.CreateCommandInstance
         Return New NativeCommand(action, predicate)
     End Function
 
-    Public Function CreateTextChangedCommandInstance(action As Action(Of Object), predicate As Func(Of Object, Boolean)) As Object Implements ICommandFactory.CreateTextChangedCommandInstance
+    Public Function CreateTextChangedCommandInstance(action As Action(Of Object), predicate As Func(Of Object, Boolean)) As Object Implements ICommandFactory.CreateTextChangedCommandInstance, Global.Tortenix.Core.ICommandFactory.CreateTextChangedCommandInstance, Global.Tortenix.Xperios.Core.ICommandFactory.CreateTextChangedCommandInstance
         Return New NativeTextChangedCommand(action, predicate)
     End Function
 
