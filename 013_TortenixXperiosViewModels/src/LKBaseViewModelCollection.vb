@@ -628,12 +628,16 @@ Public MustInherit Class LKBaseViewModelCollection
         End Set
     End Property
 
+    ''' <summary>
+    ''' The selected row is the current one: IsCurrent and the lists' SetSelectedAsync(-1) find it
+    ''' again by ID after a reload.
+    ''' </summary>
     Public Property SelectedLKModel As ILKBaseViewModel Implements ILKBaseViewModelCollection.SelectedLKModel
         Get
-            Throw New NotImplementedException()
+            Return CurrentLKModel
         End Get
         Set(value As ILKBaseViewModel)
-            Throw New NotImplementedException()
+            CurrentLKModel = value
         End Set
     End Property
 End Class

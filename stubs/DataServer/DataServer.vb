@@ -125,7 +125,7 @@ Public Class DataServer
                     Case "synccachemanager/getcachechangedlist"
                         Return GetCacheList(Db, ParseDate(Query("LastSyncDateTime")), String.Equals(Query("SharedOnly"), "True", StringComparison.OrdinalIgnoreCase))
                     Case "synccachemanager/getcachefulltablelist"
-                        Return GetCacheList(Db, Date.MinValue, False)
+                        Return GetFullTableList(Db, DatabaseFile)
                 End Select
 
                 For RouteNo = 0 To Routes.Length - 1
@@ -427,6 +427,30 @@ Public Class DataServer
             End Using
         End Using
         Return New ServerObjectReplyContext(Of DatabaseCacheModel) With {.ReplyObject = Cache}
+    End Function
+
+    ''' <summary>
+    ''' Every table of this database and, for a customer, the master database's tables marked as
+    ''' shared: the client keeps a local and a master copy of each shared table, and makes both
+    ''' from this list on its first sync of a session.
+    ''' </summary>
+    Private Function GetFullTableList(Db As SqliteConnection, DatabaseFile As String) As ServerObjectReplyContext(Of DatabaseCacheModel)
+        Dim Full = GetCacheList(Db, Date.MinValue, False)
+        Dim MasterFile = Path.Combine(DataFolder, "Master.db")
+        If DatabaseFile = MasterFile Then Return Full
+        Using Master As New SqliteConnection("Data Source=" & MasterFile)
+            Master.Open()
+            For Each Item In GetCacheList(Master, Date.MinValue, True).ReplyObject.CacheList
+                Dim Own = Full.ReplyObject.CacheList.FirstOrDefault(Function(c) c.TableName = Item.TableName)
+                If Own Is Nothing Then
+                    Item.UseMasterDatabase = False
+                    Full.ReplyObject.CacheList.Add(Item)
+                Else
+                    Own.SharedTable = True
+                End If
+            Next
+        End Using
+        Return Full
     End Function
 
     ''' <summary>

@@ -1,11 +1,7 @@
 Imports System.IO
-Imports System.Net
-Imports System.Net.Http
-Imports System.Net.Sockets
 Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.DataProxy
 Imports Tortenix.Xperios.Models
-Imports StandIn = DataServer
 Imports Xunit
 
 ' The program's proxies (024's BaseProxy through 054, and 039's) against the data server's
@@ -15,29 +11,15 @@ Imports Xunit
 Public Class DataServerTests
     Implements IDisposable
 
-    Private Const MasterKey As String = "YOUR-MASTER-API-KEY"
     Private ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "tortenix-dataserver-" & Guid.NewGuid.ToString("N"))
-    Private ReadOnly Server As StandIn.DataServer
-    Private ReadOnly Client As HttpClient
+    Private ReadOnly Server As StandInServer
 
     Public Sub New()
-        Dim Port As Integer
-        Dim Probe As New TcpListener(IPAddress.Loopback, 0)
-        Probe.Start()
-        Port = CType(Probe.LocalEndpoint, IPEndPoint).Port
-        Probe.Stop()
-        Server = New StandIn.DataServer($"http://127.0.0.1:{Port}/api/", Folder, MasterKey)
-        Server.Start()
-        ' A client that already has a BaseAddress keeps it, so the proxies go to the stand-in.
-        Client = New HttpClient With {.BaseAddress = New Uri($"http://127.0.0.1:{Port}/api/")}
-        Tortenix.Xperios.Shared.DataProxy.TortenixBaseProxy.SetWebAccessDefaults(Function() Task.FromResult(Client))
-        Tortenix.Xperios.DataProxy.TortenixBaseProxy.SetWebAccessDefaults(Function() Task.FromResult(Client))
-        Tortenix.Core.BaseProxy.WorkOffline = False
+        Server = New StandInServer(Folder)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Server.Dispose()
-        Client.Dispose()
     End Sub
 
     ' 054's base proxy, to reach 024's connection check.

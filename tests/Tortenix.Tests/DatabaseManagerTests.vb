@@ -1,7 +1,4 @@
 Imports System.IO
-Imports System.Net
-Imports System.Net.Http
-Imports System.Net.Sockets
 Imports Tortenix.Core.ViewModels
 Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.DataProxy
@@ -20,10 +17,8 @@ Imports Xunit
 Public Class DatabaseManagerTests
     Implements IDisposable
 
-    Private Const MasterKey As String = "YOUR-MASTER-API-KEY"
     Private ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "tortenix-dbmanager-" & Guid.NewGuid.ToString("N"))
-    Private ReadOnly Server As DataServer.DataServer
-    Private ReadOnly Client As HttpClient
+    Private ReadOnly Server As StandInServer
     Private ReadOnly Platform As TestPlatform
     Private ReadOnly ZendevioID As Guid = Guid.NewGuid
     Private ReadOnly Manager As DatabaseManagerViewModel
@@ -31,17 +26,7 @@ Public Class DatabaseManagerTests
     Private ReadOnly RanBackgroundThreads As Boolean = Bootstrapper.RunBackgroundThreads
 
     Public Sub New()
-        Dim Port As Integer
-        Dim Probe As New TcpListener(IPAddress.Loopback, 0)
-        Probe.Start()
-        Port = CType(Probe.LocalEndpoint, IPEndPoint).Port
-        Probe.Stop()
-        Server = New DataServer.DataServer($"http://127.0.0.1:{Port}/api/", Path.Combine(Folder, "server"), MasterKey)
-        Server.Start()
-        Client = New HttpClient With {.BaseAddress = New Uri($"http://127.0.0.1:{Port}/api/")}
-        Tortenix.Xperios.Shared.DataProxy.TortenixBaseProxy.SetWebAccessDefaults(Function() Task.FromResult(Client))
-        Tortenix.Xperios.DataProxy.TortenixBaseProxy.SetWebAccessDefaults(Function() Task.FromResult(Client))
-        Tortenix.Core.BaseProxy.WorkOffline = False
+        Server = New StandInServer(Path.Combine(Folder, "server"))
 
         ' As winSplash and App_Startup set them up, with the sign-in and the platform standing in.
         Bootstrapper.IsDesignMode = False
@@ -61,7 +46,6 @@ Public Class DatabaseManagerTests
     Public Sub Dispose() Implements IDisposable.Dispose
         LocalDatabase.CloseConnections().Wait()
         Server.Dispose()
-        Client.Dispose()
         Bootstrapper.PlatformHelper = Nothing
         Bootstrapper.ZendevioAuthentication = Nothing
         Bootstrapper.IsDesignMode = WasDesignMode

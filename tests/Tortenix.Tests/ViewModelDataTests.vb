@@ -1,0 +1,192 @@
+Imports System.IO
+Imports System.Threading
+Imports Tortenix.Xperios.Core
+Imports Tortenix.Xperios.DataProxy
+Imports Tortenix.Xperios.Models
+Imports Tortenix.Xperios.ViewModels
+Imports Bootstrapper = Tortenix.Core.ViewModels.Bootstrapper
+Imports LocalDatabase = Tortenix.Xperios.Shared.DataProxy.LocalDatabase
+Imports ProxyHelper = Tortenix.Xperios.Shared.DataProxy.ProxyHelper
+Imports Xunit
+
+' 013's view models against the data server's stand-in (stubs/DataServer, in process on a free
+' 127.0.0.1 port): the sync manager fills the local cache, a lookup collection lists it, and a
+' record card loads and saves through its proxy. The state a picked database leaves (customer,
+' keys, open local cache) is set up as DatabaseManagerViewModel sets it.
+<Collection("LocalDatabase")>
+Public Class ViewModelDataTests
+    Implements IDisposable
+
+    Private ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "tortenix-vmdata-" & Guid.NewGuid.ToString("N"))
+    Private ReadOnly Server As StandInServer
+    Private ReadOnly RunBackgroundThreads As Boolean = Bootstrapper.RunBackgroundThreads
+    Private ReadOnly IsDesignMode As Boolean = Bootstrapper.IsDesignMode
+    Private ReadOnly Customer As New CustomerModel With {.CustomerID = Guid.NewGuid, .CustomerNo = 200000 + New Random().Next(1, 99999), .APIKey0 = Guid.NewGuid}
+
+    Public Sub New()
+        Server = New StandInServer(Path.Combine(Folder, "server"))
+        Tortenix.Core.BaseProxy.InternetConnection = True
+        ProxyHelper.DataProxyAssembly = GetType(CreditReasonProxy).Assembly
+        ' As App_Startup: the bootstrapper is up (out of design mode) and errors go to the server's log.
+        Bootstrapper.IsDesignMode = False
+        Bootstrapper.Bind(Of IErrorLogProxy, ErrorLogProxy)()
+        ' The console's input watch is a background thread (the "notasks" switch turns it off).
+        Bootstrapper.RunBackgroundThreads = False
+        XperiosViewModel.DatabaseManagerViewModel = New DatabaseManagerViewModel
+        XperiosViewModel.ConsoleViewModel = New ConsoleViewModel
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        LocalDatabase.CloseConnections().Wait(10000)
+        Bootstrapper.RunBackgroundThreads = RunBackgroundThreads
+        Bootstrapper.IsDesignMode = IsDesignMode
+        Server.Dispose()
+        Try
+            Directory.Delete(Folder, True)
+        Catch ex As IOException
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The customer stands in the master database, and the program holds it as
+    ''' ValidateDataConnectionAsync and GetCurrentUserAndCustomerDetailsAsync leave it, with its
+    ''' local cache open.
+    ''' </summary>
+    Private Async Function PickDatabaseAsync() As Task
+        Using Master As New CustomerProxy(True)
+            Dim Saved = Await Master.UpdateCustomerModelAsync(Customer)
+            Assert.True(Saved.Success, Saved.ErrorContext?.Message)
+        End Using
+        ProxyHelper.CustomerNo = Customer.CustomerNo
+        ProxyHelper.CustomerAPIKey = Customer.APIKey0.ToString.ToUpper
+        XperiosViewModel.CurrentCustomerModel = Customer
+        XperiosViewModel.CurrentUserModel = New UserModel With {.UserID = Guid.NewGuid, .LicenceAllocated = True, .ContactModel = New ContactModel With {.ContactID = Guid.NewGuid}, .UserRightModels = New List(Of UserRightModel)}
+        Dim Contact As New ZendevioContactViewModel With {.ZendevioContactModel = New ZendevioContactModel}
+        Contact.ZendevioID = Guid.NewGuid
+        XperiosViewModel.ZendevioContactViewModel = Contact
+        LocalDatabase.LocalDatabasePath = Path.Combine(Folder, "cache")
+        LocalDatabase.IsMobile = False
+        LocalDatabase.ForceResync = False
+        Dim Opened = Await LocalDatabase.OpenLocalDatabase(Customer.CustomerNo, False)
+        Assert.True(Opened.Success, Opened.ErrorContext?.Message)
+        ' A new cache makes the first sync run the console's start-up work (menus, desktop tasks,
+        ' assistants), which is no part of these jobs.
+        LocalDatabase.IsNewDatabase = False
+        XperiosViewModel.DatabaseManagerViewModel.FirstSyncOfThisSession = True
+    End Function
+
+    ''' <summary>
+    ''' One pass of the sync loop the console starts, stopped as CloseDatabaseAsync stops it.
+    ''' </summary>
+    Private Async Function SyncOnceAsync() As Task
+        Dim Before = LocalDatabase.GetLastSyncDateTime().ReplyObject
+        LocalDatabase.CancellationTokenSource = New CancellationTokenSource
+        Dim Manager = XperiosViewModel.DatabaseManagerViewModel
+        Dim Shown = CType(XperiosViewModel.ConsoleViewModel, ConsoleViewModel)
+        Dim Progress As New Concurrent.ConcurrentQueue(Of String)
+        Dim Syncing = Manager.ManageDatabaseSyncAsync(Sub(TableName, TableProgress, SyncProgress, Complete) Progress.Enqueue(TableProgress))
+        Dim Deadline = Date.Now.AddSeconds(60)
+        Do Until LocalDatabase.GetLastSyncDateTime().ReplyObject > Before AndAlso Not LocalDatabase.SyncInProgress
+            Dim State = Shown.CurrentProcess & " | " & String.Join("; ", Progress) & " | " & String.Join("; ", Shown.ListNotifications.Select(Function(n) n.NotificationDsc))
+            Assert.True(Date.Now < Deadline, "The sync did not finish: " & State)
+            If Syncing.IsCompleted Then Assert.Fail("The sync loop ended: " & If(Syncing.IsFaulted, Syncing.Exception.ToString, Syncing.Result.ErrorContext?.Message) & " | " & State)
+            Await Task.Delay(100)
+        Loop
+        Assert.Empty(Shown.ListNotifications.Select(Function(n) n.NotificationDsc))
+        LocalDatabase.CancellationTokenSource.Cancel()
+        Manager.AbortWorkerProcesses = True
+        Await Syncing
+    End Function
+
+    Private Shared Async Function SaveOnServerAsync(ParamArray Reasons As CreditReasonModel()) As Task
+        Using Proxy As New CreditReasonProxy
+            Dim Saved = Await Proxy.UpdateCreditReasonModelListAsync(Reasons.ToList())
+            Assert.True(Saved.Success, Saved.ErrorContext?.Message)
+        End Using
+    End Function
+
+    <Fact>
+    Public Async Function LookupListsTheRowsTheSyncBroughtFromTheServer() As Task
+        Await PickDatabaseAsync()
+        Await SaveOnServerAsync(New CreditReasonModel With {.CreditReason = Guid.NewGuid, .CreditReasonDsc = "Teacher absent"},
+                                New CreditReasonModel With {.CreditReason = Guid.NewGuid, .CreditReasonDsc = "Lesson cancelled"},
+                                New CreditReasonModel With {.CreditReason = Guid.NewGuid, .CreditReasonDsc = "Old reason", .Archive = True})
+
+        Await SyncOnceAsync()
+
+        Dim Lookup As New LKCreditReasonViewModelCollection
+        Dim Loaded = Await Lookup.LoadLookupItemsAsync()
+        Assert.True(Loaded.Success, Loaded.ErrorContext?.Message)
+        Assert.Equal({"Lesson cancelled", "Old reason", "Teacher absent"}, Lookup.VMLK.Select(Function(x) x.CreditReasonDsc).ToArray())
+        ' The list shown leaves archived rows out.
+        Assert.Equal({"Lesson cancelled", "Teacher absent"}, Lookup.VMFilteredLK.Select(Function(x) x.CreditReasonDsc).ToArray())
+    End Function
+
+    <Fact>
+    Public Async Function ReloadedLookupKeepsTheCurrentRowSelected() As Task
+        Await PickDatabaseAsync()
+        Dim Rows = {New CreditReasonModel With {.CreditReason = Guid.NewGuid, .CreditReasonDsc = "Teacher absent"},
+                    New CreditReasonModel With {.CreditReason = Guid.NewGuid, .CreditReasonDsc = "Lesson cancelled"}}.ToList()
+        Using Proxy As New CreditReasonProxy
+            Assert.True(Proxy.ValidateLocalTable().Success)
+            Assert.True((Await Proxy.UpdateCreditReasonListToSyncAsync(True, Rows)).Success)
+        End Using
+        Dim Lookup As New LKCreditReasonViewModelCollection
+        Assert.True((Await Lookup.LoadLookupItemsAsync()).Success)
+        Await Lookup.SetCurrentLKViewModelAsync(Lookup.VMLK.Single(Function(x) x.CreditReasonDsc = "Teacher absent"))
+
+        Assert.True((Await Lookup.LoadLookupItemsAsync()).Success)
+
+        Dim Current = Assert.Single(Lookup.VMLK, Function(x) x.IsCurrent)
+        Assert.Equal("Teacher absent", Current.CreditReasonDsc)
+        Assert.Same(Current, Lookup.CurrentLKModel)
+    End Function
+
+    <Fact>
+    Public Async Function RecordCardSavesAChangedFieldToTheServer() As Task
+        Await PickDatabaseAsync()
+        Dim Reason As New CreditReasonModel With {.CreditReason = Guid.NewGuid, .CreditReasonDsc = "Lesson cancelled"}
+        Await SaveOnServerAsync(Reason)
+        ' The console's record-card container, as DisplayRecordCardView sets it up.
+        XperiosViewModel.ConsoleViewModel.DisplayContainerViewModel = New DisplayContainerViewModel With {.LKViewModelCollection = New LKCreditReasonViewModelCollection}
+
+        Dim Card As New CreditReasonViewModel
+        Card.SetDisplayContainerViewModel(XperiosViewModel.ConsoleViewModel.DisplayContainerViewModel)
+        Dim Opened = Await Card.GetItemAsync(Reason.CreditReason)
+        Assert.True(Opened.Success, Opened.ErrorContext?.Message)
+        Assert.Equal("Lesson cancelled", Card.CreditReasonDsc)
+
+        Card.CreditReasonDsc = "Lesson cancelled by school"
+        Dim Saved = Await Card.SaveDataAsync()
+        Assert.True(Saved.Success, Saved.ErrorContext?.Message)
+        Assert.False(Card.Modified)
+
+        Dim Fresh As New CreditReasonViewModel
+        Assert.True((Await Fresh.GetItemAsync(Reason.CreditReason)).Success)
+        Assert.Equal("Lesson cancelled by school", Fresh.CreditReasonDsc)
+    End Function
+
+    <Fact>
+    Public Async Function SyncBringsARowChangedOnTheServerIntoTheCache() As Task
+        Await PickDatabaseAsync()
+        Dim Reason As New CreditReasonModel With {.CreditReason = Guid.NewGuid, .CreditReasonDsc = "Teacher absent"}
+        Await SaveOnServerAsync(Reason)
+        Await SyncOnceAsync()
+
+        Reason.CreditReasonDsc = "Teacher ill"
+        Reason.MarkAsModified()
+        Await SaveOnServerAsync(Reason)
+        Using Proxy As New CreditReasonProxy
+            Assert.Equal("Teacher absent", (Await Proxy.CreditReasonLookupItemAsync(Reason.CreditReason)).Model.CreditReasonDsc)
+        End Using
+
+        Await SyncOnceAsync()
+
+        Using Proxy As New CreditReasonProxy
+            Dim Cached = Await Proxy.CreditReasonLookupItemAsync(Reason.CreditReason)
+            Assert.True(Cached.Success, Cached.ErrorContext?.Message)
+            Assert.Equal("Teacher ill", Cached.Model.CreditReasonDsc)
+        End Using
+    End Function
+
+End Class
