@@ -48,6 +48,8 @@ Partial Public Class Application
         ' binding registered here.
         Bootstrapper.Bind(Of IZendevioAuthentication, Xperios.MSAL.ZendevioAuthentication)()
         Bootstrapper.Bind(Of ICommandFactory, Xperios.WPF.GenericCommand)()
+        ' 043's base view models and the Zendevio ones ask for it under 024's name of the same interface.
+        Bootstrapper.Bind(Of Core.ICommandFactory, Xperios.WPF.GenericCommand)()
         Bootstrapper.Bind(Of IErrorLogProxy, ErrorLogProxy)()
         Bootstrapper.Bind(Of IViewLoader, ViewLoader)()
         Bootstrapper.Bind(Of IHelpManager, HelpManager)()

@@ -5,12 +5,12 @@ Imports Tortenix.Xperios.Core
 ''' as Object.
 ''' </summary>
 Public Class GenericCommand
-    Implements ICommandFactory
-    Public Function CreateCommandInstance(action As Action(Of Object), predicate As Func(Of Object, Boolean)) As Object Implements ICommandFactory.CreateCommandInstance
+    Implements ICommandFactory, Global.Tortenix.Core.ICommandFactory
+    Public Function CreateCommandInstance(action As Action(Of Object), predicate As Func(Of Object, Boolean)) As Object Implements ICommandFactory.CreateCommandInstance, Global.Tortenix.Core.ICommandFactory.CreateCommandInstance
         Return New NativeCommand(action, predicate)
     End Function
 
-    Public Function CreateTextChangedCommandInstance(action As Action(Of Object), predicate As Func(Of Object, Boolean)) As Object Implements ICommandFactory.CreateTextChangedCommandInstance
+    Public Function CreateTextChangedCommandInstance(action As Action(Of Object), predicate As Func(Of Object, Boolean)) As Object Implements ICommandFactory.CreateTextChangedCommandInstance, Global.Tortenix.Core.ICommandFactory.CreateTextChangedCommandInstance
         Return New NativeTextChangedCommand(action, predicate)
     End Function
 End Class
