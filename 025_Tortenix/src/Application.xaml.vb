@@ -173,6 +173,8 @@ Partial Public Class Application
         Next
 
         BaseProxy.InternetConnection = UpAndRunning
+        ' The shared proxies (054's cache, sync and connection check) wait on 024's flag.
+        Core.BaseProxy.InternetConnection = UpAndRunning
         ' ConsoleViewModel may still be Nothing while the splash is showing.
         XperiosViewModel.ConsoleViewModel?.BroadcastRefreshToolbar()
     End Sub
