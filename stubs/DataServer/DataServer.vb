@@ -1,9 +1,10 @@
 ' Stands in for the program's REST data server (the API service behind 024 BaseProxy, 054
 ' TortenixBaseProxy and the 039/057 proxies), which can't be had. One generic handler serves every
-' model of 038: one table per model, made from the model's own GetCreateSQLite, in a SQLite file
-' of its own. The APIKey header chooses the database: the master key gives Master.db, a customer's
-' APIKey0 (looked up in the master database's tblCustomer) gives Customer<CustomerNo>.db; any
-' other key is refused. A model on a contact (customer, user) comes with its contact row, and
+' model of 038: one table per model, made from the model's own GetCreateSQLite (the configuration,
+' which has none, from its properties), in a SQLite file of its own; the configuration summary is
+' read from that table. The APIKey header chooses the database: the master key gives Master.db, a
+' customer's APIKey0 (looked up in the master database's tblCustomer) gives Customer<CustomerNo>.db;
+' any other key is refused. A model on a contact (customer, user) comes with its contact row, and
 ' {Model}DependantsMask brings its dependant lists (a user's rights). Replies are 014's envelopes,
 ' written with Newtonsoft's default settings as BaseProxy reads them.
 Imports System.Globalization
@@ -126,6 +127,8 @@ Public Class DataServer
                         Return GetCacheList(Db, ParseDate(Query("LastSyncDateTime")), String.Equals(Query("SharedOnly"), "True", StringComparison.OrdinalIgnoreCase))
                     Case "synccachemanager/getcachefulltablelist"
                         Return GetFullTableList(Db, DatabaseFile)
+                    Case "configuration/selectsummary"
+                        Return New ServerModelListReplyContext(Of IBaseModel) With {.ModelList = SelectSummary(Db)}
                 End Select
 
                 For RouteNo = 0 To Routes.Length - 1
@@ -181,14 +184,29 @@ Public Class DataServer
         If Tables.TryGetValue(Name, Table) Then Return Table
         Dim ModelType = ModelAssembly.GetType("Tortenix.Xperios.Models." & Name & "Model", False, True)
         Dim Create = ModelType?.GetMethod("GetCreateSQLite", BindingFlags.Public Or BindingFlags.Static, Nothing, {GetType(Boolean)}, Nothing)
-        If Create Is Nothing OrElse Not GetType(IBaseModel).IsAssignableFrom(ModelType) Then Return Nothing
-        Table = New ModelTable With {.ModelType = ModelType, .CreateSQL = CType(Create.Invoke(Nothing, {False}), List(Of String))}
+        If ModelType Is Nothing OrElse Not GetType(IBaseModel).IsAssignableFrom(ModelType) Then Return Nothing
+        If Create Is Nothing AndAlso Not GetType(RecordCardBaseModel).IsAssignableFrom(ModelType) Then Return Nothing
+        Table = New ModelTable With {.ModelType = ModelType, .CreateSQL = If(Create Is Nothing, GetCreateFromProperties(ModelType), CType(Create.Invoke(Nothing, {False}), List(Of String)))}
         Table.TableName = Regex.Match(Table.CreateSQL(0), "CREATE\s+TABLE\s+\[?(\w+)", RegexOptions.IgnoreCase).Groups(1).Value
         For Each Prop In ModelType.GetProperties(BindingFlags.Public Or BindingFlags.Instance)
             If Prop.CanRead AndAlso Prop.CanWrite AndAlso Prop.GetIndexParameters().Length = 0 AndAlso Not Table.Properties.ContainsKey(Prop.Name) Then Table.Properties.Add(Prop.Name, Prop)
         Next
         Tables.Add(Name, Table)
         Return Table
+    End Function
+
+    ''' <summary>
+    ''' The table of a record model that has no GetCreateSQLite (the configuration: one record on the
+    ''' server, which no local cache holds, so it goes into no tblSyncTables): a column for each of
+    ''' the model's own properties, keyed on the one named as the model, and the columns that every
+    ''' GetCreateSQLite ends with.
+    ''' </summary>
+    Private Shared Function GetCreateFromProperties(ModelType As Type) As List(Of String)
+        Dim Name = ModelType.Name.Substring(0, ModelType.Name.Length - "Model".Length)
+        Dim Columns = ModelType.GetProperties(BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.DeclaredOnly).
+            Where(Function(p) p.CanWrite AndAlso p.GetIndexParameters().Length = 0).
+            Select(Function(p) $"[{p.Name}]" & If(p.Name = Name, " Primary Key", ""))
+        Return New List(Of String) From {$"CREATE TABLE tbl{Name}({String.Join(", ", Columns)}, [Archive], [RecordDeleted] NOT NULL, [ModifiedDateTime], [LastSyncDateTime])"}
     End Function
 
     Private Sub EnsureTable(Db As SqliteConnection, Table As ModelTable)
@@ -451,6 +469,26 @@ Public Class DataServer
             Next
         End Using
         Return Full
+    End Function
+
+    ''' <summary>
+    ''' The configuration rows as Configuration_SelectSummaryModel, each summary property taking the
+    ''' configuration's value of the same name (the summary has no property of its own).
+    ''' </summary>
+    Private Function SelectSummary(Db As SqliteConnection) As List(Of IBaseModel)
+        Dim Table = GetModelTable("Configuration")
+        EnsureTable(Db, Table)
+        Dim Summaries As New List(Of IBaseModel)
+        For Each Row In ReadModels(Db, Table, New Specialized.NameValueCollection, "")
+            Dim Summary As New Configuration_SelectSummaryModel
+            For Each Prop In GetType(Configuration_SelectSummaryModel).GetProperties(BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.DeclaredOnly)
+                Dim Source As PropertyInfo = Nothing
+                If Prop.CanWrite AndAlso Table.Properties.TryGetValue(Prop.Name, Source) Then Prop.SetValue(Summary, Source.GetValue(Row))
+            Next
+            Summary.SetInitialState()
+            Summaries.Add(Summary)
+        Next
+        Return Summaries
     End Function
 
     ''' <summary>

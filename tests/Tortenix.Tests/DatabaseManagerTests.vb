@@ -38,6 +38,7 @@ Public Class DatabaseManagerTests
                 .FirstName = "Jo", .Surname = "Hart", .ZendevioRole = "User"}}
         XperiosViewModel.CurrentCustomerModel = Nothing
         XperiosViewModel.CurrentUserModel = Nothing
+        XperiosViewModel.CurrentConfiguration = Nothing
         Manager = New DatabaseManagerViewModel
         XperiosViewModel.DatabaseManagerViewModel = Manager
         XperiosViewModel.ConsoleViewModel = New ConsoleViewModel
@@ -55,7 +56,7 @@ Public Class DatabaseManagerTests
     ''' <summary>
     ''' A customer in the master database, with its contact and the user's association to it, and
     ''' in the customer's own database the user (on its contact, found by the Zendevio ID), holding
-    ''' the user group of Right when one is given.
+    ''' the user group of Right when one is given, and the customer's configuration.
     ''' </summary>
     Private Async Function StoreCustomerAndUserAsync(CustomerNo As Integer, LicenceAllocated As Boolean, Optional Right As UserGroupRightModel = Nothing) As Task(Of CustomerModel)
         Dim Customer As New CustomerModel With {.CustomerNo = CustomerNo, .APIKey0 = Guid.NewGuid, .DatabaseMinorVersion = 12,
@@ -89,6 +90,11 @@ Public Class DatabaseManagerTests
             Dim Saved = Await Proxy.UpdateUserModelAsync(User)
             Assert.True(Saved.Success, Saved.ErrorContext?.Message)
         End Using
+        Using Proxy As New ConfigurationProxy(CustomerKey)
+            Dim Saved = Await Proxy.UpdateConfigurationModelAsync(New ConfigurationModel With {.BusinessName = "Riverside Music Service Ltd",
+                .UseGroups = True, .WriteOffLimit = 2.5D})
+            Assert.True(Saved.Success, Saved.ErrorContext?.Message)
+        End Using
         If Right Is Nothing Then Return Customer
         Using Proxy As New UserRightProxy(CustomerKey)
             Dim Saved = Await Proxy.UpdateUserRightModelAsync(New UserRightModel With {.UserID = User.UserID, .UserGroup = Right.UserGroup})
@@ -120,6 +126,10 @@ Public Class DatabaseManagerTests
         Assert.Equal(Customer.APIKey0.ToString.ToUpper, ProxyHelper.CustomerAPIKey)
         Assert.True(File.Exists(Path.Combine(Folder, "cache", "TortenixLocal_200701.sync")))
         Assert.Equal(ZendevioID, XperiosViewModel.CurrentUserModel.ContactModel.ZendevioContactID)
+        ' The customer's configuration, as its summary.
+        Assert.Equal("Riverside Music Service Ltd", XperiosViewModel.CurrentConfiguration.BusinessName)
+        Assert.True(XperiosViewModel.CurrentConfiguration.UseGroups)
+        Assert.Equal(2.5D, XperiosViewModel.CurrentConfiguration.WriteOffLimit)
         ' The user's group gives read and write on its function.
         Assert.Equal(3, CInt(MenuManager.UserFunctionRights("Pupils")))
         Assert.False(MenuManager.UserIsAnAdministrator)
