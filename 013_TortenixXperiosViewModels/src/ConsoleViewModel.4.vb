@@ -130,6 +130,8 @@ Partial Public Class ConsoleViewModel
         'Initialise Desktop Tasks
         XperiosViewModel.DesktopTasksViewModel = New DesktopTasksViewModel()
         Await XperiosViewModel.DesktopTasksViewModel.DefineXperiosTasksAsync()
+        ' The task counts are refreshed each minute from here on, as the user tasks start in V5.
+        If Bootstrapper.RunBackgroundThreads Then Task.Run(Function() XperiosViewModel.DatabaseManagerViewModel.RunXperiosTasksMonitorLoopAsync(_cts.Token))
         ' This is not awaited, so the cache update runs in the background while startup continues.
         Task.Run(AddressOf InitialiseEverydayDataCacheUpdateTaskAsync)
 
