@@ -1,5 +1,6 @@
 Imports Xunit
 Imports Tortenix.Core.ViewModels
+Imports Tortenix.Xperios.ViewModels
 
 Public Class CoreLanguageTests
 
@@ -10,6 +11,17 @@ Public Class CoreLanguageTests
 
         Assert.Equal("Fallback text", Text)
         Assert.Equal("Fallback text", TortenixLanguage.MissingResources("NoSuchCoreTextKey"))
+    End Sub
+
+    ' The Xperios strings ask the core strings for a key they lack, which keeps it for the Ctrl+Shift+R copy.
+    <Fact>
+    Public Sub XperiosMissingKeyFallsThroughToCoreAndIsRecorded()
+        XperiosLanguage.ViewModelAssembly = GetType(AcademicYearViewModel).Assembly
+
+        Dim Text = XperiosLanguage.GetLanguageString("NoSuchXperiosTextKey", "Xperios fallback")
+
+        Assert.Equal("Xperios fallback", Text)
+        Assert.Equal("Xperios fallback", TortenixLanguage.MissingResources("NoSuchXperiosTextKey"))
     End Sub
 
 End Class

@@ -1,10 +1,14 @@
+Imports System.Reflection
+Imports Tortenix.Core.ViewModels
 Imports Tortenix.Models
 Imports Tortenix.ViewModels
 Imports Tortenix.Xperios.Core
 Imports Xunit
 
 ' V5's record card for an area (049), on 043's record-card base: a model loaded into the card and
-' its description changed there.
+' its description changed there; and V5's menu (049's Menu.xml), which names the record cards.
+' The menu is MenuManager's shared state, which the Xperios console's tests also load.
+<Collection("LocalDatabase")>
 Public Class V5RecordCardTests
 
     <Fact>
@@ -34,6 +38,24 @@ Public Class V5RecordCardTests
 
         Assert.Equal("North", Model.AreaDsc)
         Assert.False(Card.Modified)
+    End Sub
+
+    <Fact>
+    Public Sub TheV5MenuLoadsFromItsResourceAndEachRecordCardItNamesStands()
+        ' As ConsoleViewModel loads it once a database is open.
+        Dim ViewModels As Assembly = GetType(ConsoleViewModel).Assembly
+        Dim Reply = MenuManager.LoadMenu(ViewModels.GetManifestResourceStream(ViewModels.GetName.Name & ".Menu.xml"), ViewModels)
+
+        Assert.True(Reply.Success)
+        Assert.Equal(MenuCommandType.TaskMenu, MenuManager.MenuStack.ChildItems.Single(Function(x) x.ItemKey = "Tasks_Band").ItemType)
+        Dim Cards = MenuManager.MenuStack.ChildItems.SelectMany(Function(x) x.ChildItems.Concat(x.ChildItems.SelectMany(Function(y) y.ChildItems))).
+            Where(Function(x) x.ItemType = MenuCommandType.RecordCard OrElse x.ItemType = MenuCommandType.SingleRecordCard).ToList
+        Assert.Contains(Cards, Function(x) x.ItemKey = "Pupil")
+        For Each Card In Cards
+            ' The names the console opens an entry by: its lookup list and its record card.
+            Assert.NotNull(ViewModels.GetType("Tortenix.ViewModels.LK" & Card.ItemKey & "ViewModelCollection"))
+            Assert.IsAssignableFrom(Of IRecordCardBaseViewModel)(Card.GetViewModel)
+        Next
     End Sub
 
 End Class
