@@ -1,4 +1,6 @@
 Imports System.IO
+Imports System.Runtime.Remoting.Messaging
+Imports System.Runtime.Remoting.Proxies
 Imports Tortenix.Core.ViewModels
 Imports Tortenix.Xperios.Core
 Imports Tortenix.Xperios.DataProxy
@@ -12,14 +14,16 @@ Imports Xunit
 ' with, and opens the chosen one: the customer and user look-ups go through 039's proxies to the
 ' data server's stand-in (stubs/DataServer, started in process on a free 127.0.0.1 port), the local
 ' cache through 054's LocalDatabase. Customers, users and licences are rows stored in the stand-in
-' first. The program's view models and proxies keep shared state, hence the collection.
+' first. Then ConsoleViewModel.InitialiseConsoleViewModelAsync starts the console as winSplash
+' does with one database. The program's view models and proxies keep shared state, hence the
+' collection.
 <Collection("LocalDatabase")>
 Public Class DatabaseManagerTests
     Implements IDisposable
 
     Private ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "tortenix-dbmanager-" & Guid.NewGuid.ToString("N"))
     Private ReadOnly Server As StandInServer
-    Private ReadOnly Platform As TestPlatform
+    Private ReadOnly Platform As New TestPlatform
     Private ReadOnly ZendevioID As Guid = Guid.NewGuid
     Private ReadOnly Manager As DatabaseManagerViewModel
     Private ReadOnly WasDesignMode As Boolean = Bootstrapper.IsDesignMode
@@ -31,14 +35,18 @@ Public Class DatabaseManagerTests
         ' As winSplash and App_Startup set them up, with the sign-in and the platform standing in.
         Bootstrapper.IsDesignMode = False
         Bootstrapper.RunBackgroundThreads = False
-        Platform = New TestPlatform(Path.Combine(Folder, "cache"))
-        Bootstrapper.PlatformHelper = Platform
+        Bootstrapper.Bind(Of Tortenix.Xperios.DataProxy.IErrorLogProxy, ErrorLogProxy)()
+        ProxyHelper.DataProxyAssembly = GetType(AcademicYearProxy).Assembly
+        Platform.DataFolder = Path.Combine(Folder, "cache")
+        Bootstrapper.PlatformHelper = CType(Platform.GetTransparentProxy(), IPlatformHelper)
         Bootstrapper.ZendevioAuthentication = New SignIn.ZendevioAuthentication With {
             .SignInUser = New SignIn.ZendevioClaim With {.ZendevioID = ZendevioID, .Email = "j.hart@riverside.example",
                 .FirstName = "Jo", .Surname = "Hart", .ZendevioRole = "User"}}
         XperiosViewModel.CurrentCustomerModel = Nothing
         XperiosViewModel.CurrentUserModel = Nothing
         XperiosViewModel.CurrentConfiguration = Nothing
+        ' Set by ConsoleView, which the program makes before the splash.
+        XperiosViewModel.WebView2Version = "130.0.0.0"
         Manager = New DatabaseManagerViewModel
         XperiosViewModel.DatabaseManagerViewModel = Manager
         XperiosViewModel.ConsoleViewModel = New ConsoleViewModel
@@ -58,7 +66,7 @@ Public Class DatabaseManagerTests
     ''' in the customer's own database the user (on its contact, found by the Zendevio ID), holding
     ''' the user group of Right when one is given, and the customer's configuration.
     ''' </summary>
-    Private Async Function StoreCustomerAndUserAsync(CustomerNo As Integer, LicenceAllocated As Boolean, Optional Right As UserGroupRightModel = Nothing) As Task(Of CustomerModel)
+    Private Async Function StoreCustomerAndUserAsync(CustomerNo As Integer, LicenceAllocated As Boolean, ParamArray Rights As UserGroupRightModel()) As Task(Of CustomerModel)
         Dim Customer As New CustomerModel With {.CustomerNo = CustomerNo, .APIKey0 = Guid.NewGuid, .DatabaseMinorVersion = 12,
             .Status = CustomerModel.StatusEnum.Configured}
         Customer.ContactModel.ContactID = Customer.CustomerID
@@ -95,14 +103,16 @@ Public Class DatabaseManagerTests
                 .UseGroups = True, .WriteOffLimit = 2.5D})
             Assert.True(Saved.Success, Saved.ErrorContext?.Message)
         End Using
-        If Right Is Nothing Then Return Customer
+        If Rights.Length = 0 Then Return Customer
         Using Proxy As New UserRightProxy(CustomerKey)
-            Dim Saved = Await Proxy.UpdateUserRightModelAsync(New UserRightModel With {.UserID = User.UserID, .UserGroup = Right.UserGroup})
+            Dim Saved = Await Proxy.UpdateUserRightModelAsync(New UserRightModel With {.UserID = User.UserID, .UserGroup = Rights(0).UserGroup})
             Assert.True(Saved.Success, Saved.ErrorContext?.Message)
         End Using
         Using Proxy As New UserGroupRightProxy(CustomerKey)
-            Dim Saved = Await Proxy.UpdateUserGroupRightModelAsync(Right)
-            Assert.True(Saved.Success, Saved.ErrorContext?.Message)
+            For Each GroupRight In Rights
+                Dim Saved = Await Proxy.UpdateUserGroupRightModelAsync(GroupRight)
+                Assert.True(Saved.Success, Saved.ErrorContext?.Message)
+            Next
         End Using
         Return Customer
     End Function
@@ -148,133 +158,72 @@ Public Class DatabaseManagerTests
         Assert.Null(XperiosViewModel.CurrentUserModel)
     End Function
 
+    <Fact>
+    Public Async Function ConsoleStartsWithTheUsersMenuOnceTheNewCacheHasSynced() As Task
+        Dim Group = Guid.NewGuid
+        Await StoreCustomerAndUserAsync(200801, True, New UserGroupRightModel With {.UserGroup = Group, .FunctionKey = "Contact", .ReadAccess = True},
+            New UserGroupRightModel With {.UserGroup = Group, .FunctionKey = "ServiceRequest", .ReadAccess = True})
+        Dim Console = CType(XperiosViewModel.ConsoleViewModel, ConsoleViewModel)
+        Assert.True((Await Manager.InitialiseDatabaseManagerViewModelAsync()).Success)
+        Dim Opened = Await Manager.ValidateDataConnectionAsync()
+        Assert.True(Opened.Success, Opened.ErrorContext?.Message)
+
+        Dim Started = Await Console.InitialiseConsoleViewModelAsync()
+
+        Assert.True(Started.Success, Started.ErrorContext?.Message)
+        Assert.Equal(ConsoleViewDisplayModeEnum.Home, Console.DisplayMode)
+        Assert.True(Console.DatabaseIsOpen)
+        ' The cache is new, so the menu waits for the first sync; the sync loop, which the console
+        ' starts itself when background tasks are on, runs here until the menu is built.
+        Assert.Null(Console.HamburgerMenuItems)
+        Dim Built As New TaskCompletionSource(Of Boolean)
+        AddHandler Console.PropertyChanged, Sub(Sender, e) If e.PropertyName = NameOf(Console.HamburgerMenuItems) Then Built.TrySetResult(True)
+        LocalDatabase.CancellationTokenSource = New Threading.CancellationTokenSource
+        Dim Syncing = Manager.ManageDatabaseSyncAsync(Sub(TableName, TableProgress, SyncProgress, Complete)
+                                                      End Sub)
+        Dim Finished = Await Task.WhenAny(Built.Task, Syncing, Task.Delay(TimeSpan.FromSeconds(90)))
+        Assert.True(Finished Is Built.Task, "The console's menu was not built: " & Console.CurrentProcess & " | " & String.Join("; ", Platform.Errors.Concat(Console.ListNotifications.Select(Function(n) n.NotificationDsc))))
+        ' Stopped as CloseDatabaseAsync stops it. The start-up work goes on to the desktop tasks,
+        ' whose scan of every loaded assembly's types fails under Mono once an assembly with WPF
+        ' types is loaded (other tests load some), so its end is not awaited for a result.
+        LocalDatabase.CancellationTokenSource.Cancel()
+        Manager.AbortWorkerProcesses = True
+        Await Task.WhenAny(Syncing)
+
+        ' Of Menu.xml's headings the user may open entries under Tasks and Contacts only.
+        Assert.Equal({"Tasks_Band", "Contacts", "Training", "OnlineResource"}, Console.HamburgerMenuItems.Select(Function(x) x.ToolBarItemKey).ToArray())
+        Assert.True(Console.ShowMenuItems)
+    End Function
+
     ''' <summary>
     ''' The platform's UI calls (the WPF PlatformHelper of 030 in the program): the application
-    ''' data folder is the test's cache folder, and error messages are kept.
+    ''' data folder is the test's cache folder and error messages are kept; no other call is made
+    ''' on this path (any other throws NotSupportedException).
     ''' </summary>
     Private Class TestPlatform
-        Implements IPlatformHelper
+        Inherits RealProxy
 
-        Private ReadOnly DataFolder As String
+        Public DataFolder As String
         Public ReadOnly Errors As New List(Of String)
 
-        Public Sub New(DataFolder As String)
-            Me.DataFolder = DataFolder
+        Public Sub New()
+            MyBase.New(GetType(IPlatformHelper))
         End Sub
 
-        Public Function ApplicationDataFolder(ProductName As String, IsProduction As Boolean) As String Implements IPlatformHelper.ApplicationDataFolder
-            Return DataFolder
+        Public Overrides Function Invoke(Message As IMessage) As IMessage
+            Dim Method = CType(Message, IMethodCallMessage)
+            Dim Result As Object = Nothing
+            Select Case Method.MethodName
+                Case NameOf(IPlatformHelper.ApplicationDataFolder)
+                    Result = DataFolder
+                Case NameOf(IPlatformHelper.DisplayErrorMessage)
+                    Errors.Add(Method.Args(0) & ": " & If(TryCast(Method.Args(1), IErrorContext)?.Message, If(TryCast(Method.Args(1), Exception)?.Message, Method.Args(1))))
+                Case NameOf(IPlatformHelper.DisplayMessage)
+                Case Else
+                    Return New ReturnMessage(New NotSupportedException(Method.MethodName), Method)
+            End Select
+            Return New ReturnMessage(Result, Nothing, 0, Method.LogicalCallContext, Method)
         End Function
-        Public Sub DisplayErrorMessage(Title As String, Message As String, Optional SetOwner As Boolean = True) Implements IPlatformHelper.DisplayErrorMessage
-            Errors.Add(Title & ": " & Message)
-        End Sub
-        Public Sub DisplayErrorMessage(Title As String, ErrorContext As IErrorContext, Optional SetOwner As Boolean = True) Implements IPlatformHelper.DisplayErrorMessage
-            Errors.Add(Title & ": " & ErrorContext.Message)
-        End Sub
-        Public Sub DisplayErrorMessage(Title As String, ex As Exception, Optional SetOwner As Boolean = True) Implements IPlatformHelper.DisplayErrorMessage
-            Errors.Add(Title & ": " & ex.Message)
-        End Sub
-        Public Sub DisplayMessage(Title As String, Message As String) Implements IPlatformHelper.DisplayMessage
-        End Sub
-        Public Sub InvokeUI(Action As Action) Implements IPlatformHelper.InvokeUI
-            Action()
-        End Sub
-        Public Function GetTempFolder() As String Implements IPlatformHelper.GetTempFolder
-            Return Path.GetTempPath()
-        End Function
-        Public Function IsNetworkAvailable() As Boolean Implements IPlatformHelper.IsNetworkAvailable
-            Return True
-        End Function
-
-        ' The rest is screen, clipboard and camera work that this path never asks for.
-        Public Function GetLastDeviceInput() As Date Implements IPlatformHelper.GetLastDeviceInput
-            Throw New NotSupportedException()
-        End Function
-        Public Sub LoadConfig(ProductName As String) Implements IPlatformHelper.LoadConfig
-            Throw New NotSupportedException()
-        End Sub
-        Public Function LoadConfig() As ServerReplyContext Implements IPlatformHelper.LoadConfig
-            Throw New NotSupportedException()
-        End Function
-        Public Sub DisplayConfigWindow() Implements IPlatformHelper.DisplayConfigWindow
-            Throw New NotSupportedException()
-        End Sub
-        Public ReadOnly Property TortenixConfigViewModel As TortenixConfigViewModel Implements IPlatformHelper.TortenixConfigViewModel
-            Get
-                Throw New NotSupportedException()
-            End Get
-        End Property
-        Public ReadOnly Property WindowIcon As String Implements IPlatformHelper.WindowIcon
-            Get
-                Throw New NotSupportedException()
-            End Get
-        End Property
-        Public Function GetDocumentsFolder(ProductName As String, IsProduction As Boolean) As String Implements IPlatformHelper.GetDocumentsFolder
-            Throw New NotSupportedException()
-        End Function
-        Public Function GetExecutingFolder() As String Implements IPlatformHelper.GetExecutingFolder
-            Throw New NotSupportedException()
-        End Function
-        Public Function GetImageSource(MediaFile As Object) As Object Implements IPlatformHelper.GetImageSource
-            Throw New NotSupportedException()
-        End Function
-        Public Function GetImageStream(mediaFile As Object) As Object Implements IPlatformHelper.GetImageStream
-            Throw New NotSupportedException()
-        End Function
-        Public Function GetImageFromStorageAsync() As Task(Of StorageFile) Implements IPlatformHelper.GetImageFromStorageAsync
-            Throw New NotSupportedException()
-        End Function
-        Public Function TakePictureAsync() As Task(Of Byte()) Implements IPlatformHelper.TakePictureAsync
-            Throw New NotSupportedException()
-        End Function
-        Public Function Question(Title As String, Message As String) As Boolean Implements IPlatformHelper.Question
-            Throw New NotSupportedException()
-        End Function
-        Public Function QuestionAsync(Title As String, Message As String) As Task(Of Boolean) Implements IPlatformHelper.QuestionAsync
-            Throw New NotSupportedException()
-        End Function
-        Public Function Question(Title As String, Message As String, IncludeCancel As Boolean) As Integer Implements IPlatformHelper.Question
-            Throw New NotSupportedException()
-        End Function
-        Public Function QuestionAsync(Title As String, Message As String, IncludeCancel As Boolean) As Task(Of Integer) Implements IPlatformHelper.QuestionAsync
-            Throw New NotSupportedException()
-        End Function
-        Public Sub ClipboardSave(Data As Object) Implements IPlatformHelper.ClipboardSave
-            Throw New NotSupportedException()
-        End Sub
-        Public Function ClipboardGet() As ClipboardContent Implements IPlatformHelper.ClipboardGet
-            Throw New NotSupportedException()
-        End Function
-        Public Function ResizeImageAsync(Image As Byte()) As Task(Of Byte()) Implements IPlatformHelper.ResizeImageAsync
-            Throw New NotSupportedException()
-        End Function
-        Public Function GetImageSourceFromPathGeomentry(Background As Tortenix.Core.ViewModels.TortenixCoreEnums.StandardColoursEnum, Path As String, Optional Width As Integer = 35, Optional Height As Integer = 35, Optional Scale As Single = 1) As Object Implements IPlatformHelper.GetImageSourceFromPathGeomentry
-            Throw New NotSupportedException()
-        End Function
-        Public Function GetImageSourceFromPathGeomentry(Path As String, Optional Width As Integer = 35, Optional Height As Integer = 35, Optional Scale As Single = 1) As Object Implements IPlatformHelper.GetImageSourceFromPathGeomentry
-            Throw New NotSupportedException()
-        End Function
-        Public Function GetResourceImage(ResourceName As String) As Object Implements IPlatformHelper.GetResourceImage
-            Throw New NotSupportedException()
-        End Function
-        Public Function GetImageSourceFromDataArray(DataArray As Byte()) As Object Implements IPlatformHelper.GetImageSourceFromDataArray
-            Throw New NotSupportedException()
-        End Function
-        Public Function GetStdColour(StandardColour As Tortenix.Core.ViewModels.TortenixCoreEnums.StandardColoursEnum) As Object Implements IPlatformHelper.GetStdColour
-            Throw New NotSupportedException()
-        End Function
-        Public Function GetZendevioAuthentication() As Object Implements IPlatformHelper.GetZendevioAuthentication
-            Throw New NotSupportedException()
-        End Function
-        Public Function GetCoreResourceImage(ResourceName As String) As Object Implements IPlatformHelper.GetCoreResourceImage
-            Throw New NotSupportedException()
-        End Function
-        Public Function GetTextFromScannerResult(Result As Object) As String Implements IPlatformHelper.GetTextFromScannerResult
-            Throw New NotSupportedException()
-        End Function
-        Public Sub ForceShutdown() Implements IPlatformHelper.ForceShutdown
-            Throw New NotSupportedException()
-        End Sub
     End Class
 
 End Class
