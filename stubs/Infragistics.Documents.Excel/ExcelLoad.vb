@@ -1,5 +1,6 @@
 ' Stands in for Workbook.Load of the commercial document library (Infragistics.Documents.Excel), which can't be had:
-' reads back the Excel 2003 XML spreadsheet that Workbook.Save (Documents.Excel.vb) writes.
+' reads back the Excel 2003 XML spreadsheet that Workbook.Save (Documents.Excel.vb) writes, and hands an .xlsx
+' package (a zip) on to ExcelDataReader.
 Imports System.IO
 Imports System.Xml
 
@@ -14,8 +15,12 @@ Namespace Infragistics.Documents.Excel
             End Using
         End Function
 
-        ''' <summary>Loads a workbook from a stream holding an Excel 2003 XML spreadsheet; numbers come back as Double.</summary>
+        ''' <summary>Loads a workbook from a stream holding an Excel 2003 XML spreadsheet or an .xlsx; numbers come back as Double.</summary>
         Public Shared Function Load(stream As Stream) As Workbook
+            Dim start = stream.Position
+            Dim isPackage = stream.ReadByte() = AscW("P"c) AndAlso stream.ReadByte() = AscW("K"c)
+            stream.Position = start
+            If isPackage Then Return LoadPackage(stream)
             Dim ns = "urn:schemas-microsoft-com:office:spreadsheet"
             Dim doc As New XmlDocument()
             doc.Load(stream)
@@ -46,6 +51,24 @@ Namespace Infragistics.Documents.Excel
                     Next
                 Next
             Next
+            Return book
+        End Function
+
+        Private Shared Function LoadPackage(stream As Stream) As Workbook
+            Dim book As New Workbook(WorkbookFormat.Excel2007)
+            Using reader = ExcelDataReader.ExcelReaderFactory.CreateOpenXmlReader(stream, New ExcelDataReader.ExcelReaderConfiguration With {.LeaveOpen = True})
+                Do
+                    Dim sheet = book.Worksheets.Add(reader.Name)
+                    Dim rowIndex = 0
+                    While reader.Read()
+                        For cellIndex = 0 To reader.FieldCount - 1
+                            Dim value = reader.GetValue(cellIndex)
+                            If value IsNot Nothing Then sheet.Rows(rowIndex).Cells(cellIndex).Value = value
+                        Next
+                        rowIndex += 1
+                    End While
+                Loop While reader.NextResult()
+            End Using
             Return book
         End Function
 

@@ -195,6 +195,19 @@ Public Class DatabaseManagerTests
         Assert.True(Console.ShowMenuItems)
     End Function
 
+    <Fact>
+    Public Async Function ImportWizardExportsTheTeacherTemplateToTheDataFolder() As Task
+        Directory.CreateDirectory(Platform.DataFolder)
+        Dim Wizard As New DataImportViewModel
+
+        Await Wizard.ProcessCommandAsync("TeacherExport")
+
+        Assert.Empty(Platform.Errors)
+        Assert.True(Wizard.TeacherTemplateExportedVisible)
+        Assert.Equal("Exported to " & Platform.DataFolder, Wizard.TeacherTemplateExported)
+        Assert.True(File.Exists(Path.Combine(Platform.DataFolder, "TeacherTemplate.xlsx")))
+    End Function
+
     ''' <summary>
     ''' The platform's UI calls (the WPF PlatformHelper of 030 in the program): the application
     ''' data folder is the test's cache folder and error messages are kept; no other call is made
